@@ -1,0 +1,34 @@
+Module Globals
+
+#Region "objects"
+
+
+
+#Region "datatable"
+
+    Private WithEvents mDT As CaliberData.Data
+    ''' <summary>
+    ''' Created on first use and shared by every caller in the namespace until KillDT disposes and
+    ''' clears it.
+    ''' </summary>
+    Public ReadOnly Property DT() As CaliberData.Data
+        Get
+            If mDT Is Nothing Then
+                mDT = New CaliberData.Data
+            End If
+            Return mDT
+        End Get
+    End Property
+    Public Sub KillDT()
+
+        If Not mDT Is Nothing Then
+            mDT.Dispose()
+            mDT = Nothing
+        End If
+
+    End Sub
+#End Region
+
+#End Region
+
+End Module

@@ -1,0 +1,156 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmConfigureClientDelinquencyFeeTypes
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmConfigureClientDelinquencyFeeTypes))
+        Me.btnClose = New ControlsLib.DJButton()
+        Me.ImageList2 = New System.Windows.Forms.ImageList()
+        Me.btnSave = New ControlsLib.DJButton()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.lblProcessName = New System.Windows.Forms.Label()
+        Me.cmbPostingCodes = New ControlsLib.BMComboBox()
+        CType(Me.btnClose, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.btnSave, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.cmbPostingCodes, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.cmbPostingCodes.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'btnClose
+        '
+        Me.btnClose.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnClose.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnClose.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.btnClose.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnClose.ImageIndex = 3
+        Me.btnClose.ImageKey = ""
+        Me.btnClose.ImageList = Me.ImageList2
+        Me.btnClose.ImageToTextAlignment = DevExpress.XtraEditors.ImageAlignToText.LeftCenter
+        Me.btnClose.Location = New System.Drawing.Point(355, 122)
+        Me.btnClose.Name = "btnClose"
+        Me.btnClose.Size = New System.Drawing.Size(74, 27)
+        Me.btnClose.TabIndex = 43
+        Me.btnClose.Text = " Cancel"
+        Me.btnClose.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnClose.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.btnClose.UseVisualStyleBackColor = False
+        '
+        'ImageList2
+        '
+        Me.ImageList2.ImageStream = CType(resources.GetObject("ImageList2.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.ImageList2.TransparentColor = System.Drawing.Color.Black
+        Me.ImageList2.Images.SetKeyName(0, "CheckBoxHS.png")
+        Me.ImageList2.Images.SetKeyName(1, "UnCheckBoxHS.png")
+        Me.ImageList2.Images.SetKeyName(2, "saveHS.png")
+        Me.ImageList2.Images.SetKeyName(3, "ClosePreviewHS.bmp")
+        '
+        'btnSave
+        '
+        Me.btnSave.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnSave.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnSave.Enabled = False
+        Me.btnSave.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.btnSave.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnSave.ImageIndex = 2
+        Me.btnSave.ImageKey = ""
+        Me.btnSave.ImageList = Me.ImageList2
+        Me.btnSave.ImageToTextAlignment = DevExpress.XtraEditors.ImageAlignToText.LeftCenter
+        Me.btnSave.Location = New System.Drawing.Point(275, 122)
+        Me.btnSave.Name = "btnSave"
+        Me.btnSave.Size = New System.Drawing.Size(74, 27)
+        Me.btnSave.TabIndex = 44
+        Me.btnSave.Text = " Save"
+        Me.btnSave.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnSave.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.btnSave.UseVisualStyleBackColor = False
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.BackColor = System.Drawing.Color.Transparent
+        Me.Label1.Location = New System.Drawing.Point(12, 44)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(384, 13)
+        Me.Label1.TabIndex = 45
+        Me.Label1.Text = "Select Client Posting Code to use for posting under this Delinquency Fee Type."
+        '
+        'lblProcessName
+        '
+        Me.lblProcessName.AutoSize = True
+        Me.lblProcessName.BackColor = System.Drawing.Color.Transparent
+        Me.lblProcessName.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblProcessName.Location = New System.Drawing.Point(12, 9)
+        Me.lblProcessName.Name = "lblProcessName"
+        Me.lblProcessName.Size = New System.Drawing.Size(45, 13)
+        Me.lblProcessName.TabIndex = 46
+        Me.lblProcessName.Text = "Label2"
+        '
+        'cmbPostingCodes
+        '
+        Me.cmbPostingCodes.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cmbPostingCodes.AutoCompleteCustomSource = CType(resources.GetObject("cmbPostingCodes.AutoCompleteCustomSource"), Object)
+        Me.cmbPostingCodes.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.None
+        Me.cmbPostingCodes.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.None
+        Me.cmbPostingCodes.DrawMode = System.Windows.Forms.DrawMode.Normal
+        Me.cmbPostingCodes.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cmbPostingCodes.DropDownWidth = 0
+        Me.cmbPostingCodes.DroppedDown = False
+        Me.cmbPostingCodes.FormattingEnabled = False
+        Me.cmbPostingCodes.Location = New System.Drawing.Point(12, 63)
+        Me.cmbPostingCodes.MaxDropDownItems = 7
+        Me.cmbPostingCodes.Name = "cmbPostingCodes"
+        Me.cmbPostingCodes.Size = New System.Drawing.Size(417, 20)
+        Me.cmbPostingCodes.Sorted = False
+        Me.cmbPostingCodes.TabIndex = 47
+        '
+        'frmConfigureClientDelinquencyFeeTypes
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
+        Me.ClientSize = New System.Drawing.Size(441, 161)
+        Me.Controls.Add(Me.cmbPostingCodes)
+        Me.Controls.Add(Me.lblProcessName)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.btnClose)
+        Me.Controls.Add(Me.btnSave)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Name = "frmConfigureClientDelinquencyFeeTypes"
+        Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Hide
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "Client Delinquency Settings"
+        CType(Me.btnClose, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.btnSave, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.cmbPostingCodes.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.cmbPostingCodes, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents btnClose As ControlsLib.DJButton
+    Friend WithEvents btnSave As ControlsLib.DJButton
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents lblProcessName As System.Windows.Forms.Label
+    Friend WithEvents ImageList2 As System.Windows.Forms.ImageList
+    Friend WithEvents cmbPostingCodes As ControlsLib.BMComboBox
+
+End Class

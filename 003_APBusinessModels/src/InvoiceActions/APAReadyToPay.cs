@@ -1,0 +1,9 @@
+using System;
+
+namespace APBusiness.Models.InvoiceActions
+{
+    [Serializable]
+    public class APAReadyToPay : APInvoiceAction
+    {
+    }
+}

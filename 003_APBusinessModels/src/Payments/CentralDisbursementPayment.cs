@@ -1,0 +1,15 @@
+using Abstracts.AP;
+
+namespace APBusiness.Models.Payments
+{
+    public class CentralDisbursementPayment : APCentralDisbursementPaymentABS
+    {
+        /// <summary>
+        /// Adds nothing to the base class.
+        /// </summary>
+        public CentralDisbursementPayment()
+            : base()
+        {
+        }
+    }
+}

@@ -1,0 +1,54 @@
+Partial Class frmAPAutomation
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents dataViewContainer_PanelControl As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents dataViewMaster_GridView As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents dataViewDetails_PaymentHistory_GridView As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents dataViewDetails_Invoices_GridView As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents dataView_GridControl As DevExpress.XtraGrid.GridControl
+    Friend WithEvents dateFilterTo_LabelControl As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents dateFilterFrom_LabelControl As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents dateFilterTo_DateEdit As DevExpress.XtraEditors.DateEdit
+    Friend WithEvents dateFilter_Button As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents dateFilterContainerBig_StackPanel As DevExpress.Utils.Layout.StackPanel
+    Friend WithEvents dateFilterContainerSmall_StackPanel As DevExpress.Utils.Layout.StackPanel
+    Friend WithEvents dateFilterFrom_DateEdit As DevExpress.XtraEditors.DateEdit
+    Friend WithEvents layoutViewRoot_ControlGroup As DevExpress.XtraLayout.LayoutControlGroup
+    Friend WithEvents layoutView_LayoutControl As DevExpress.XtraLayout.LayoutControl
+    Friend WithEvents layoutViewRightItem_LayoutControlItem As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents layoutViewLeftItem_LayoutControlItem As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents layoutViewContainer_PanelControl As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents layoutViewSplitter_SplitterItem As DevExpress.XtraLayout.SplitterItem
+    Friend WithEvents navViewStatus_ChartControl_Veltalix As DevExpress.XtraCharts.ChartControl
+    Friend WithEvents navView_NavBarControl As DevExpress.XtraNavBar.NavBarControl
+    Friend WithEvents navViewBatchesMenuItem_NavBarGroup As DevExpress.XtraNavBar.NavBarGroup
+    Friend WithEvents navViewBatchesContentContainer_NavBarGroupControlContainer_Veltalix As DevExpress.XtraNavBar.NavBarGroupControlContainer
+    Friend WithEvents navViewPaymentsMenuItem_NavBarGroup_Veltalix As DevExpress.XtraNavBar.NavBarGroup
+    Friend WithEvents navViewTransactionsContentContainer_NavBarGroupControlContainer_Veltalix As DevExpress.XtraNavBar.NavBarGroupControlContainer
+    Friend WithEvents navViewContainer_PanelControl As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents loading_ProgressPanel As DevExpress.XtraWaitForm.ProgressPanel
+    Friend WithEvents dataViewDetails_BatchHistory_GridView As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents tabControlMain As TabControl
+    Friend WithEvents tabVeltalix As TabPage
+    Friend WithEvents tabAvid As TabPage
+    Friend WithEvents dataViewDetails_Invoices_GridView_Avid As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents dataViewDetails_ChildPayments_GridView_Avid As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents dataViewDetails_PaymentHistory_GridView_Avid As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents navViewTransactionsContentContainer_NavBarGroupControlContainer_Avid As DevExpress.XtraNavBar.NavBarGroupControlContainer
+    Friend WithEvents layoutViewRoot_ControlGroup_Avid As DevExpress.XtraLayout.LayoutControlGroup
+    Friend WithEvents layoutViewRightItem_LayoutControlItem_Avid As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents layoutViewLeftItem_LayoutControlItem_Avid As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents layoutViewSplitter_SplitterItem_Avid As DevExpress.XtraLayout.SplitterItem
+    Friend WithEvents layoutViewContainer_PanelControl_Avid As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents layoutView_LayoutControl_Avid As DevExpress.XtraLayout.LayoutControl
+    Friend WithEvents dataViewContainer_PanelControl_Avid As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents dataView_GridControl_Avid As DevExpress.XtraGrid.GridControl
+    Friend WithEvents dataViewMaster_GridView_Avid As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents navViewContainer_PanelControl_Avid As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents navView_NavBarControl_Avid As DevExpress.XtraNavBar.NavBarControl
+    Friend WithEvents navViewBatchesContentContainer_NavBarGroupControlContainer_Avid As DevExpress.XtraNavBar.NavBarGroupControlContainer
+    Friend WithEvents navViewStatus_ChartControl_Avid As DevExpress.XtraCharts.ChartControl
+    Friend WithEvents dateFilterContainerBig_StackPanel_Avid As DevExpress.Utils.Layout.StackPanel
+    Friend WithEvents dateFilterContainerSmall_StackPanel_Avid As DevExpress.Utils.Layout.StackPanel
+    Friend WithEvents dateFilterFrom_LabelControl_Avid As DevExpress.XtraEditors.LabelControl
+End Class

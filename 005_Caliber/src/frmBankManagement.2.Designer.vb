@@ -1,0 +1,57 @@
+Partial Class frmBankManagement
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents txtCountry As ControlsLib.DJTextBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents txtZip As ControlsLib.DJTextBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents txtState As ControlsLib.DJTextBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents txtCity As ControlsLib.DJTextBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents txtAddress2 As ControlsLib.DJTextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents txtAddress1 As ControlsLib.DJTextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents txtName As ControlsLib.DJTextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents txtFax As ControlsLib.DJTextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents txtMobilePhone As ControlsLib.DJTextBox
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents txtOfficePhone As ControlsLib.DJTextBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents txtContact As ControlsLib.DJTextBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents txtCheckingRoutingNumber As ControlsLib.DJTextBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents tpAddress As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents tpRoutingNum As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents tpContact As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents tpLockbox As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents btnSave As ControlsLib.DJButton
+    Friend WithEvents btnCancel As ControlsLib.DJButton
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents txtBranch As ControlsLib.DJTextBox
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents pnlMain As System.Windows.Forms.Panel
+    Friend WithEvents btnConfigureLockboxImport As ControlsLib.DJButton
+    Friend WithEvents txtBranchID As ControlsLib.DJTextBox
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents txtFractional As ControlsLib.DJTextBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents btnOutputLockboxVerification As ControlsLib.DJButton
+    Friend WithEvents btnBuildNachaFile As ControlsLib.DJButton
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents btnPreNote As ControlsLib.DJButton
+    Friend WithEvents txtDepositRoutingNumber As ControlsLib.DJTextBox
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents Column1 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colDepositRouting As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column3 As System.Windows.Forms.DataGridViewTextBoxColumn
+End Class

@@ -1,0 +1,53 @@
+Partial Class frmBankManagement
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents Column9 As DataGridViewTextBoxColumn
+    Friend WithEvents tpCoupon As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents GroupBox3 As GroupBox
+    Friend WithEvents Label19 As Label
+    Friend WithEvents txtRemitAddr1 As ControlsLib.DJTextBox
+    Friend WithEvents Label20 As Label
+    Friend WithEvents txtRemitAddr2 As ControlsLib.DJTextBox
+    Friend WithEvents Label21 As Label
+    Friend WithEvents txtRemitCity As ControlsLib.DJTextBox
+    Friend WithEvents Label22 As Label
+    Friend WithEvents txtRemitState As ControlsLib.DJTextBox
+    Friend WithEvents Label23 As Label
+    Friend WithEvents txtRemitZip As ControlsLib.DJTextBox
+    Friend WithEvents Label24 As Label
+    Friend WithEvents txtRemitCountry As ControlsLib.DJTextBox
+    Friend WithEvents txtMgmtCoID As ControlsLib.DJTextBox
+    Friend WithEvents Label25 As Label
+    Friend WithEvents Label26 As Label
+    Friend WithEvents cmbCoupon As ControlsLib.BMComboBox
+    Friend WithEvents Panel3 As Panel
+    Friend WithEvents Label27 As Label
+    Friend WithEvents cmbLockbox As ControlsLib.BMComboBox
+    Friend WithEvents chkUnbalanced As ControlsLib.TGCheckBox
+    Friend WithEvents chkRemoveTAcctExtension As ControlsLib.TGCheckBox
+    Friend WithEvents txtAlternateRtNumber As ControlsLib.DJTextBox
+    Friend WithEvents chkAlternate As ControlsLib.TGCheckBox
+    Friend WithEvents cmbPositivePayOutput As ControlsLib.BMComboBox
+    Friend WithEvents Label28 As Label
+    Friend WithEvents Label29 As Label
+    Friend WithEvents cmbScanLine As ControlsLib.BMComboBox
+    Friend WithEvents Label30 As Label
+    Friend WithEvents cmbACHICDCodes As ControlsLib.BMComboBox
+    Friend WithEvents pbHelp As PictureBox
+    Friend WithEvents btnQUAVENO As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents ToolTip1 As ToolTip
+    Friend WithEvents DataGridViewTextBoxColumn1 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn2 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn3 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn4 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn5 As DataGridViewTextBoxColumn
+    Friend WithEvents btnLoadQUAVENOData As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents chkNoPositivePay As ControlsLib.TGCheckBox
+    Friend WithEvents btnClearImport As ControlsLib.DJButton
+    Friend WithEvents cboAdvancedIntegration As ControlsLib.BMComboBox
+    Friend WithEvents pnlQUAVENO As Panel
+    Friend WithEvents Label31 As Label
+    Friend WithEvents pnlELMENIA As Panel
+    Friend WithEvents btnChangePartner As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents btnELMENIASettings As DevExpress.XtraEditors.SimpleButton
+End Class

@@ -1,0 +1,55 @@
+Partial Class frmBillingPreviewDX
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Private WithEvents dgMain As ControlsLib.DJDataGridView
+    Friend WithEvents btnPost As ControlsLib.DJButton
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents btnCancel As ControlsLib.DJButton
+    Friend WithEvents pbConfigure As PictureBox
+    Friend WithEvents ImageList2 As ImageList
+    Friend WithEvents ToolStripContainer1 As ToolStripContainer
+    Friend WithEvents pnlMain As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents chkShowGridlines As ControlsLib.TGCheckBox
+    Friend WithEvents ContextMenuStrip1 As ContextMenuStrip
+    Friend WithEvents RemoveCheckedItemsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RemoveAllItemsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents pnlTotals As Panel
+    Friend WithEvents pbPrint As PictureBox
+    Friend WithEvents pnlWait As Panel
+    Friend WithEvents colClientName As DataGridViewTextBoxColumn
+    Friend WithEvents colClientCode As DataGridViewTextBoxColumn
+    Friend WithEvents colGroup As DataGridViewTextBoxColumn
+    Friend WithEvents colGroupCode As DataGridViewTextBoxColumn
+    Friend WithEvents colAccount As DataGridViewTextBoxColumn
+    Friend WithEvents colOwner As DataGridViewTextBoxColumn
+    Friend WithEvents colAddress As DataGridViewTextBoxColumn
+    Friend WithEvents colUnitNumber As DataGridViewTextBoxColumn
+    Friend WithEvents colTransAccount As DataGridViewTextBoxColumn
+    Friend WithEvents colPostingCode As DataGridViewTextBoxColumn
+    Friend WithEvents colCostCenter As DataGridViewTextBoxColumn
+    Friend WithEvents colPostingDate As DataGridViewTextBoxColumn
+    Friend WithEvents colDescription As DataGridViewTextBoxColumn
+    Friend WithEvents colRefNumber As DataGridViewTextBoxColumn
+    Friend WithEvents colAmount As DataGridViewTextBoxColumn
+    Friend WithEvents colACH As DataGridViewCheckBoxColumn
+    Friend WithEvents colAddToDeposit As DataGridViewCheckBoxColumn
+    Friend WithEvents SplitContainerControl1 As DevExpress.XtraEditors.SplitContainerControl
+    Friend WithEvents pvFilters As DevExpress.XtraTab.XtraTabControl
+    Friend WithEvents pgBillingRecords As ControlsLib.DJTabPage
+    Friend WithEvents pnlHOlder As Panel
+    Friend WithEvents tvMain As ControlsLib.DJTreeView
+    Friend WithEvents colDisplayName As DevExpress.XtraTreeList.Columns.TreeListColumn
+    Friend WithEvents pbHelpBillingSources As PictureBox
+    Friend WithEvents rAll As RadioButton
+    Friend WithEvents rEligible As RadioButton
+    Friend WithEvents pnlLimit As Panel
+    Friend WithEvents Label2 As Label
+    Friend WithEvents NumericUpDown1 As ControlsLib.DJNumericUpDown
+    Friend WithEvents Label3 As Label
+    Friend WithEvents btnReload As ControlsLib.DJButton
+    Friend WithEvents pgImports As ControlsLib.DJTabPage
+    Friend WithEvents llOnce As ControlsLib.DJLinkLabel
+    Friend WithEvents clbImports As ControlsLib.TGCheckedListBox
+    Friend WithEvents llEdit As ControlsLib.DJLinkLabel
+End Class

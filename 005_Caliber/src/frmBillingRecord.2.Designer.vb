@@ -1,0 +1,53 @@
+Partial Class frmBillingRecord
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents Label1 As Label
+    Friend WithEvents txtName As ControlsLib.DJTextBox
+    Friend WithEvents Label2 As Label
+    Friend WithEvents cboPostingCodes As ControlsLib.BMComboBox
+    Friend WithEvents Label5 As Label
+    Friend WithEvents txtAmount As ControlsLib.DJTextBox
+    Friend WithEvents Label3 As Label
+    Friend WithEvents chkACH As ControlsLib.TGCheckBox
+    Private WithEvents cboCalcTypes As ControlsLib.BMComboBox
+    Friend WithEvents Label4 As Label
+    Friend WithEvents dtpStart As ControlsLib.BMDatePicker
+    Friend WithEvents Label6 As Label
+    Friend WithEvents dtpEnd As ControlsLib.BMDatePicker
+    Friend WithEvents Label7 As Label
+    Friend WithEvents cboFrequencies As ControlsLib.BMComboBox
+    Friend WithEvents Label8 As Label
+    Friend WithEvents cboPostingDays As ControlsLib.BMComboBox
+    Friend WithEvents Label9 As Label
+    Friend WithEvents txtDescription As ControlsLib.BMMultiLineTextBox
+    Friend WithEvents Label10 As Label
+    Friend WithEvents cboCostCenters As ControlsLib.BMComboBox
+    Friend WithEvents Label11 As Label
+    Friend WithEvents cboBilledItemTypes As ControlsLib.BMComboBox
+    Friend WithEvents Label12 As Label
+    Friend WithEvents Label13 As Label
+    Friend WithEvents rAuto As RadioButton
+    Friend WithEvents rFixed As RadioButton
+    Friend WithEvents txtFixed As ControlsLib.DJTextBox
+    Friend WithEvents Label14 As Label
+    Friend WithEvents dgMain As ControlsLib.DJWindowsDataGridView
+    Friend WithEvents Panel1 As Panel
+    Friend WithEvents btnCancel As ControlsLib.DJButton
+    Friend WithEvents btnSave As ControlsLib.DJButton
+    Friend WithEvents ImageList1 As ImageList
+    Friend WithEvents cboAssets As ControlsLib.BMComboBox
+    Friend WithEvents Label15 As Label
+    Friend WithEvents chkAppend As ControlsLib.TGCheckBox
+    Friend WithEvents cboTransactionAccounts As ControlsLib.BMComboBox
+    Friend WithEvents Label16 As Label
+    Friend WithEvents lblNPDLabel As Label
+    Friend WithEvents lblNextPostingDate As Label
+    Friend WithEvents pnlBR1 As Panel
+    Friend WithEvents pnlBR2 As Panel
+    Friend WithEvents pnlPostingDate As Panel
+    Friend WithEvents dtpPostingDate As ControlsLib.BMDatePicker
+    Friend WithEvents Label17 As Label
+    Friend WithEvents txtRefNum As ControlsLib.DJTextBox
+    Friend WithEvents Label18 As Label
+    Friend WithEvents btnChangePostDate As ControlsLib.DJButton
+End Class

@@ -1,0 +1,50 @@
+Partial Class frmBillingRecord
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents chkAssessment As ControlsLib.TGCheckBox
+    Private WithEvents cboRounding As ControlsLib.BMComboBox
+    Friend WithEvents Label19 As Label
+    Friend WithEvents pnlRounding As Panel
+    Friend WithEvents bwLoadUnits As System.ComponentModel.BackgroundWorker
+    Friend WithEvents rRegularAssessments As RadioButton
+    Friend WithEvents rSpecialAssessments As RadioButton
+    Friend WithEvents pnlAssessments As Panel
+    Friend WithEvents DataGridViewTextBoxColumn1 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn2 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn3 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn4 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn5 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn6 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn7 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn8 As DataGridViewTextBoxColumn
+    Friend WithEvents pnlRental As Panel
+    Friend WithEvents rdoRentalGroups As RadioButton
+    Friend WithEvents rdoRentalUnits As RadioButton
+    Friend WithEvents colGroup As DataGridViewTextBoxColumn
+    Friend WithEvents colUnitNum As DataGridViewTextBoxColumn
+    Friend WithEvents colAddress As DataGridViewTextBoxColumn
+    Friend WithEvents colUnitNumber As DataGridViewTextBoxColumn
+    Friend WithEvents colSQFT As DataGridViewTextBoxColumn
+    Friend WithEvents colBillingValue As DataGridViewTextBoxColumn
+    Friend WithEvents colRentalAmount As DataGridViewTextBoxColumn
+    Friend WithEvents colFill As DataGridViewTextBoxColumn
+    Friend WithEvents pbHelpBillingRecord As PictureBox
+    Friend WithEvents StandaloneBarDockControl1 As DevExpress.XtraBars.StandaloneBarDockControl
+    Friend WithEvents BarManager1 As DevExpress.XtraBars.BarManager
+    Friend WithEvents Bar1 As DevExpress.XtraBars.Bar
+    Friend WithEvents bbiEditSelections As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiSelectAll As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiClearAll As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents barDockControlTop As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlBottom As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlLeft As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlRight As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents bbiRecordCountLabel As DevExpress.XtraBars.BarStaticItem
+    Friend WithEvents BarButtonItem1 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents Bar2 As DevExpress.XtraBars.Bar
+    Friend WithEvents bbiCopy As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiSave As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiPreview As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiPrint As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents pbHelp As PictureBox
+End Class

@@ -1,0 +1,49 @@
+Partial Class frmCaliberWebClient
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents cmnuLinks As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents AddLinkLibraryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddLinkFolderToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddLinkToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SwitchLinkToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MoveLinkUpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MoveLinkDownToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CopyLinkToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CutLinkToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PasteLinkToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents RenameLinkToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeleteLinkToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SecurityLinkToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnClose As ControlsLib.DJButton
+    Friend WithEvents ImageList2 As System.Windows.Forms.ImageList
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents sbLinkMain As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents StatusStrip2 As System.Windows.Forms.StatusStrip
+    Friend WithEvents sbMain As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents cmnuURL As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents AddNewLinkToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ViewLinkToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditLinkToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeleteLink As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MoveURLUpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MoveURLDownToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuFiles As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents AddNewDocumentToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ViewDocumentToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditNameToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UploadReplacementFileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeleteDocumentToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MoveUpToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MoveDownToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ofd1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents tabMain As DevExpress.XtraTab.XtraTabControl
+    Friend WithEvents tpDocuments As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents cmnuDocs As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents AddLibraryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,53 @@
+Partial Class frmCaliberWebClientWizard
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ShowHideToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents MoveUpToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents MoveDownToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As ToolStripSeparator
+    Friend WithEvents CopyToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CutToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents PasteToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As ToolStripSeparator
+    Friend WithEvents RenameToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents DeleteToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SecurityToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents cmnuFiles As ContextMenuStrip
+    Friend WithEvents AddNewDocumentToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ViewDocumentToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents EditNameToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents UploadReplacementFileToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents DeleteDocumentToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CopyDocument As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As ToolStripSeparator
+    Friend WithEvents WebToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ResaleToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem5 As ToolStripSeparator
+    Friend WithEvents MoveUpToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents MoveDownToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents txt_Settings_Contacts_ACHNotice As DevExpress.XtraEditors.MemoEdit
+    Friend WithEvents lci_Settings_Contacts_TxtACHNotice As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents aceClientsParent As DevExpress.XtraBars.Navigation.AccordionControlElement
+    Friend WithEvents aceClientsUsingPortal As DevExpress.XtraBars.Navigation.AccordionControlElement
+    Friend WithEvents wpClientList As DevExpress.XtraWizard.WizardPage
+    Friend WithEvents layoutControlClients As DevExpress.XtraLayout.LayoutControl
+    Friend WithEvents LayoutControlGroup10 As DevExpress.XtraLayout.LayoutControlGroup
+    Friend WithEvents lbl_Clients_LabelOne As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents LayoutControlItem29 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents lbl_Clients_LabelTwo As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents LayoutControlItem30 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents dgClients As ControlsLib.DJDataGridView
+    Friend WithEvents LayoutControlItem28 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents colCheck As DataGridViewCheckBoxColumn
+    Friend WithEvents colClient As DataGridViewTextBoxColumn
+    Friend WithEvents wpSettingsGlobalMiscSettings As DevExpress.XtraWizard.WizardPage
+    Friend WithEvents ace_Settings_GlobalMisc As DevExpress.XtraBars.Navigation.AccordionControlElement
+    Friend WithEvents layoutControl_Settings_GlobalMisc As DevExpress.XtraLayout.LayoutControl
+    Friend WithEvents txt_Settings_GlobalMisc_FailMessage As DevExpress.XtraEditors.MemoEdit
+    Friend WithEvents cb_Settings_GlobalMisc_AllowUnitAddress As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents cb_Settings_GlobalMisc_ShowFullLoginScreen As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents LayoutControlGroup11 As DevExpress.XtraLayout.LayoutControlGroup
+    Friend WithEvents lci_Settings_GlobalMisc_ShowFullLogin As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents EmptySpaceItem11 As DevExpress.XtraLayout.EmptySpaceItem
+    Friend WithEvents lci_Settings_GlobalMisc_AllowUnitAddress As DevExpress.XtraLayout.LayoutControlItem
+End Class

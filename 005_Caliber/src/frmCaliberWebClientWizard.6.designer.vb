@@ -1,0 +1,52 @@
+Partial Class frmCaliberWebClientWizard
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents accordionMain As DevExpress.XtraBars.Navigation.AccordionControl
+    Friend WithEvents aceSettingsParent As DevExpress.XtraBars.Navigation.AccordionControlElement
+    Friend WithEvents aceSettingsClientContactsParent As DevExpress.XtraBars.Navigation.AccordionControlElement
+    Friend WithEvents aceSettingsContacts As DevExpress.XtraBars.Navigation.AccordionControlElement
+    Friend WithEvents aceServiceRequestSettings As DevExpress.XtraBars.Navigation.AccordionControlElement
+    Friend WithEvents LayoutControlGroup1 As DevExpress.XtraLayout.LayoutControlGroup
+    Friend WithEvents layoutControlMain As DevExpress.XtraLayout.LayoutControl
+    Friend WithEvents btnSave As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents btnExit As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents wizMain As DevExpress.XtraWizard.WizardControl
+    Friend WithEvents wpWelcomePage As DevExpress.XtraWizard.WelcomeWizardPage
+    Friend WithEvents wpSettingsClientContacts As DevExpress.XtraWizard.WizardPage
+    Friend WithEvents wpCompletionPage As DevExpress.XtraWizard.CompletionWizardPage
+    Friend WithEvents btnNext As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents btnBack As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents lcgMain As DevExpress.XtraLayout.LayoutControlGroup
+    Friend WithEvents lciWizard As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents wpSettingsContacts As DevExpress.XtraWizard.WizardPage
+    Friend WithEvents wpSettingsServiceRequest As DevExpress.XtraWizard.WizardPage
+    Friend WithEvents layoutControl_Settings_ClientContacts As DevExpress.XtraLayout.LayoutControl
+    Friend WithEvents cb_Settings_ClientContacts_WebLinks As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents cb_Settings_ClientContacts_AllowServiceRequest As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents cb_Settings_ClientContacts_Maintenance As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents cb_Settings_ClientContacts_Documents As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents cb_Settings_ClientContacts_Delinquency As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents cb_Settings_ClientContacts_Compliance As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents cb_Settings_ClientContacts_Architectural As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents cmbSettings_ClientContacts_ContactGroup As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents cb_Settings_ClientContacts_AllowClientContacts As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents lcgSettings_ClientContact As DevExpress.XtraLayout.LayoutControlGroup
+    Friend WithEvents lci_Settings_ClientContacts_AllowClientContacts As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents lci_Settings_ClientContacts_cmbContactGroup As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents lcg_Settings_ClientContacts_Group As DevExpress.XtraLayout.LayoutControlGroup
+    Friend WithEvents lci_Settings_ClientContacts_Architectural As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents lci_Settings_ClientContacts_Compliance As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents lci_Settings_ClientContacts_Delinquency As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents lci_Settings_ClientContacts_Documents As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents lci_Settings_ClientContacts_Maintenance As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents lci_Settings_ClientContacts_AllowServiceRequests As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents lci_Settings_ClientContacts_WebLinks As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents layoutControl_Settings_Contacts As DevExpress.XtraLayout.LayoutControl
+    Friend WithEvents cb_Settings_Contacts_AllowDistribution As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents cb_Settings_Contacts_ACHSetup As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents cb_Settings_Contacts_AllowContacts As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents lcg_Settings_Contacts_Main As DevExpress.XtraLayout.LayoutControlGroup
+    Friend WithEvents lci_Settings_Contacts_AllowContacts As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents lcg_Settings_Contacts_page As DevExpress.XtraLayout.LayoutControlGroup
+    Friend WithEvents lcg_Settings_Contacts_AChSetup As DevExpress.XtraLayout.LayoutControlGroup
+End Class

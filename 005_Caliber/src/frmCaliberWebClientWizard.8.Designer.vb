@@ -1,0 +1,49 @@
+Partial Class frmCaliberWebClientWizard
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents LayoutControlItem19 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents aceDocuments As DevExpress.XtraBars.Navigation.AccordionControlElement
+    Friend WithEvents aceDocumentsParent As DevExpress.XtraBars.Navigation.AccordionControlElement
+    Friend WithEvents Bar2 As DevExpress.XtraBars.Bar
+    Friend WithEvents barBtnDocsAddFolder As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents barBtnDocsAddDoc As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents barBtnDocsDelete As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents barBtnDocsHide As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents barBtnDocsUp As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents barBtnDocsDown As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents Bar3 As DevExpress.XtraBars.Bar
+    Friend WithEvents barBtnFilesView As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents barBtnFilesAdd As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents barBtnFilesRename As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents barBtnFilesDelete As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents barBtnFilesUp As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents barBtnFilesDown As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents aceLinksParent As DevExpress.XtraBars.Navigation.AccordionControlElement
+    Friend WithEvents aceLinks As DevExpress.XtraBars.Navigation.AccordionControlElement
+    Friend WithEvents wpLinks As DevExpress.XtraWizard.WizardPage
+    Friend WithEvents BarButtonItem1 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents aceDirectoryParent As DevExpress.XtraBars.Navigation.AccordionControlElement
+    Friend WithEvents aceDirectoryClientContacts As DevExpress.XtraBars.Navigation.AccordionControlElement
+    Friend WithEvents aceDirectoryContacts As DevExpress.XtraBars.Navigation.AccordionControlElement
+    Friend WithEvents cb_Settings_ClientContacts_UpdateProfile As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents cb_Settings_ClientContacts_Notifications As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents lci_Settings_ClientContacts_Notifications As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents lci_Settings_ClientContacts_UpdateProfile As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents nud_Settings_Invoice_AllCurrent As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents nud_Settings_Invoice_PastDays As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents nud_Settings_Invoice_Rejected As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents rgInvoiceViewOptions As DevExpress.XtraEditors.RadioGroup
+    Friend WithEvents cmb_Settings_Invoice_InvoiceStage As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents lcg_Settings_ClientContacts_InvoiceSettings As DevExpress.XtraLayout.LayoutControlGroup
+    Friend WithEvents LayoutControlItem22 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem24 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlGroup7 As DevExpress.XtraLayout.LayoutControlGroup
+    Friend WithEvents lci_Settings_Invoices_RadioGroup As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem25 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents esiDaysOne1 As DevExpress.XtraLayout.EmptySpaceItem
+    Friend WithEvents esiDaysOne2 As DevExpress.XtraLayout.EmptySpaceItem
+    Friend WithEvents cb_Settings_ClientContacts_Invoices As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents LayoutControlItem20 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents txt_Settings_ServiceRequest_Email As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents lb_Settings_ServiceRequest_Emails As DevExpress.XtraEditors.ListBoxControl
+End Class

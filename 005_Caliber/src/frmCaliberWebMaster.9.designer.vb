@@ -1,0 +1,51 @@
+Partial Class frmCaliberWebMaster
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents chkCProfileMailingAddress As ControlsLib.TGCheckBox
+    Friend WithEvents Label5 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents chkShowFullScreen As ControlsLib.TGCheckBox
+    Friend WithEvents colLinkType As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colLinkText As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colLinkURL As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colLinkID As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents txtACHNotice As ControlsLib.BMMultiLineTextBox
+    Friend WithEvents Label7 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents chkCCServiceRequest As ControlsLib.TGCheckBox
+    Friend WithEvents chkCServiceRequest As ControlsLib.TGCheckBox
+    Friend WithEvents btnInvoiceSettings As System.Windows.Forms.Button
+    Friend WithEvents pnlEmail As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents txtEmail As ControlsLib.BMMultiLineTextBox
+    Friend WithEvents chkEmailOther As ControlsLib.TGCheckBox
+    Friend WithEvents chkEmailManager As ControlsLib.TGCheckBox
+    Friend WithEvents chkSendEmail As ControlsLib.TGCheckBox
+    Friend WithEvents DataGridViewCheckBoxColumn1 As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents Label3 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents pnlProviders As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents chkCProfileDisplayName As ControlsLib.TGCheckBox
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents colDocTitle As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colDocSize As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column1 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colWeb As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents colResale As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents colWebDocID As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents WebToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ResaleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Panel3 As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents rUseUnitAddress As ControlsLib.BMRadioButton
+    Friend WithEvents rUseMailingAddress As ControlsLib.BMRadioButton
+    Friend WithEvents Panel4 As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents chkAlphaOrder As ControlsLib.TGCheckBox
+    Friend WithEvents tpDirectoryListing As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents pnlDLC As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents lstDLCOrder As ControlsLib.TGListBox
+    Friend WithEvents Label4 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents pnlDLCPeople As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents chkDLCSplitSpouse As ControlsLib.TGCheckBox
+    Friend WithEvents chkDLCThirdParties As ControlsLib.TGCheckBox
+    Friend WithEvents chkDLCAllOtherOccupants As ControlsLib.TGCheckBox
+    Friend WithEvents chkDLCPrimaryOccupant As ControlsLib.TGCheckBox
+End Class

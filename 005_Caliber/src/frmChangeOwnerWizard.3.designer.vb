@@ -1,0 +1,54 @@
+Partial Class frmChangeOwnerWizard
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents cmnuOldAccounting As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ViewDetailsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents sep1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents AddNewEntryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ReverseEntryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RefundToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuViolations As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents TransferToNewOwnerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuNewViolations As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents RemoveToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuProblems As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents TransferToNewOwnerToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuNewProblems As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents RemoveToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TransferToNewOwnerToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DataGridViewTextBoxColumn11 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn12 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn13 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn15 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents cmnuNewAccounting As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents NewTransactionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RemoveToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnView As ControlsLib.DJButton
+    Friend WithEvents txtSecurityCode As ControlsLib.DJTextBox
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents txtOfficialDeedNames As ControlsLib.DJTextBox
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents chkDeactivateACH As ControlsLib.TGCheckBox
+    Friend WithEvents ViewToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ViewToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DataGridViewTextBoxColumn22 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colWONum As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn24 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn25 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn26 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents chkQueueCoupons As ControlsLib.TGCheckBox
+    Friend WithEvents EditEntryNewAccounting As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditEntryOldAccounting As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents dtpCouponStart As ControlsLib.BMDatePicker
+    Friend WithEvents dtpCouponEnd As ControlsLib.BMDatePicker
+    Friend WithEvents colDate As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colType As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colViolationNumber As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colItemName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colStatus As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents chkIsRental As ControlsLib.TGCheckBox
+    Friend WithEvents chkLoadAllHistory As ControlsLib.TGCheckBox
+    Friend WithEvents DataGridViewTextBoxColumn6 As DataGridViewTextBoxColumn
+End Class

@@ -1,0 +1,53 @@
+Partial Class frmChartofAccounts
+    Inherits Common_Objects.ToolboxBase
+
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents NewToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeleteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ofd1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents ToolStrip1 As ControlsLib.DJToolStrip
+    Friend WithEvents tsbImport As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbNew As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbEdit As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbDelete As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbClose As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbView As System.Windows.Forms.ToolStripButton
+    Friend WithEvents mniReconcileTransactions As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents sepReports As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ViewReconciliationReportsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents sepCheckingReport As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mniCheckRegister As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbPrint As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbHideShow As System.Windows.Forms.ToolStripButton
+    Friend WithEvents colCode As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colCategory As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colType As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colBalance As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents tsbZeroByFiscalYear As System.Windows.Forms.ToolStripButton
+    Friend WithEvents PropagateToToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
+    Private WithEvents lblProgress As ControlsLib.DJProgressLabel
+    Friend WithEvents sepTransfer As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BankTransferToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ViewActualBankBalanceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ViewBankStatementToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ViewPendingTransactionsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents BarDockControl2 As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents BarDockControl1 As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents BarDockControl3 As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents BarDockControl4 As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents BarDockControl6 As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents BarDockControl5 As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents BarDockControl7 As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents BarDockControl8 As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents BarDockControl10 As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents BarDockControl9 As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents BarDockControl11 As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents BarDockControl12 As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents BarDockControl14 As DevExpress.XtraBars.BarDockControl
+End Class

@@ -1,0 +1,51 @@
+Partial Class frmCheckLayout
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents chkLogo As ControlsLib.TGCheckBox
+    Friend WithEvents chkName As ControlsLib.TGCheckBox
+    Friend WithEvents chkPhone As ControlsLib.TGCheckBox
+    Friend WithEvents chkUpperSig As ControlsLib.TGCheckBox
+    Friend WithEvents chkLowerSigLine As ControlsLib.TGCheckBox
+    Friend WithEvents chkUpperSigLine As ControlsLib.TGCheckBox
+    Friend WithEvents chkJustifyCenter As ControlsLib.TGCheckBox
+    Friend WithEvents chkShowAmount As ControlsLib.TGCheckBox
+    Friend WithEvents pbCheck As System.Windows.Forms.PictureBox
+    Friend WithEvents imgL As System.Windows.Forms.ImageList
+    Friend WithEvents pnlTopBack As System.Windows.Forms.Panel
+    Friend WithEvents pnlTop As System.Windows.Forms.Panel
+    Friend WithEvents rTop As System.Windows.Forms.RadioButton
+    Friend WithEvents rMiddle As System.Windows.Forms.RadioButton
+    Friend WithEvents pnlMiddleBack As System.Windows.Forms.Panel
+    Friend WithEvents pnlMiddle As System.Windows.Forms.Panel
+    Friend WithEvents rBottom As System.Windows.Forms.RadioButton
+    Friend WithEvents pnlBottomBack As System.Windows.Forms.Panel
+    Friend WithEvents pnlBottom As System.Windows.Forms.Panel
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents cboDimensions As ControlsLib.BMComboBox
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents nudUpDown As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents nudMICRSkew As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents nudRightLeft As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents pd1 As System.Windows.Forms.PrintDialog
+    Friend WithEvents cboPrinters As ControlsLib.BMComboBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents btnSave As ControlsLib.DJButton
+    Friend WithEvents btnClose As ControlsLib.DJButton
+    Friend WithEvents btnTest As ControlsLib.DJButton
+    Friend WithEvents btnSaveAdjustments As ControlsLib.DJButton
+    Friend WithEvents chkMemo As ControlsLib.TGCheckBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents cboCheckSettings As ControlsLib.BMComboBox
+    Friend WithEvents chkDefault As ControlsLib.TGCheckBox
+    Friend WithEvents fd1 As System.Windows.Forms.FontDialog
+    Friend WithEvents chkPayeeUpperCase As ControlsLib.TGCheckBox
+    Friend WithEvents chkLowerSig As ControlsLib.TGCheckBox
+    Friend WithEvents btnShowStub As ControlsLib.DJButton
+    Friend WithEvents pnlCheck As Panel
+    Friend WithEvents pbStub As PictureBox
+    Friend WithEvents pnlStub As Panel
+End Class

@@ -1,0 +1,130 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmConfigureClientArchFeeTypes
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmConfigureClientArchFeeTypes))
+        Me.btnClose = New ControlsLib.DJButton()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
+        Me.btnSave = New ControlsLib.DJButton()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.lblProcessName = New System.Windows.Forms.Label()
+        Me.cmbPostingCodes = New ControlsLib.BMComboBox()
+        Me.SuspendLayout()
+        '
+        'btnClose
+        '
+        Me.btnClose.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnClose.BackColor = System.Drawing.SystemColors.Control
+        Me.btnClose.ImageIndex = 3
+        Me.btnClose.ImageList = Me.ImageList1
+        Me.btnClose.Location = New System.Drawing.Point(368, 122)
+        Me.btnClose.Name = "btnClose"
+        Me.btnClose.Size = New System.Drawing.Size(74, 27)
+        Me.btnClose.TabIndex = 43
+        Me.btnClose.Text = " Cancel"
+        Me.btnClose.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.btnClose.UseVisualStyleBackColor = False
+        '
+        'ImageList1
+        '
+        Me.ImageList1.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.ImageList1.TransparentColor = System.Drawing.Color.Black
+        Me.ImageList1.Images.SetKeyName(0, "CheckBoxHS.png")
+        Me.ImageList1.Images.SetKeyName(1, "UnCheckBoxHS.png")
+        Me.ImageList1.Images.SetKeyName(2, "saveHS.png")
+        Me.ImageList1.Images.SetKeyName(3, "ClosePreviewHS.bmp")
+        '
+        'btnSave
+        '
+        Me.btnSave.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnSave.BackColor = System.Drawing.SystemColors.Control
+        Me.btnSave.Enabled = False
+        Me.btnSave.ImageIndex = 2
+        Me.btnSave.ImageList = Me.ImageList1
+        Me.btnSave.Location = New System.Drawing.Point(288, 122)
+        Me.btnSave.Name = "btnSave"
+        Me.btnSave.Size = New System.Drawing.Size(74, 27)
+        Me.btnSave.TabIndex = 44
+        Me.btnSave.Text = " Save"
+        Me.btnSave.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.btnSave.UseVisualStyleBackColor = False
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.BackColor = System.Drawing.Color.Transparent
+        Me.Label1.Location = New System.Drawing.Point(12, 44)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(412, 13)
+        Me.Label1.TabIndex = 45
+        Me.Label1.Text = "Select Client Posting Code to use for posting under this Architectural Fee Type."
+        '
+        'lblProcessName
+        '
+        Me.lblProcessName.AutoSize = True
+        Me.lblProcessName.BackColor = System.Drawing.Color.Transparent
+        Me.lblProcessName.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblProcessName.Location = New System.Drawing.Point(12, 9)
+        Me.lblProcessName.Name = "lblProcessName"
+        Me.lblProcessName.Size = New System.Drawing.Size(45, 13)
+        Me.lblProcessName.TabIndex = 46
+        Me.lblProcessName.Text = "Label2"
+        '
+        'cmbPostingCodes
+        '
+        Me.cmbPostingCodes.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cmbPostingCodes.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cmbPostingCodes.FormattingEnabled = True
+        Me.cmbPostingCodes.Location = New System.Drawing.Point(12, 63)
+        Me.cmbPostingCodes.Name = "cmbPostingCodes"
+        Me.cmbPostingCodes.Size = New System.Drawing.Size(430, 21)
+        Me.cmbPostingCodes.TabIndex = 47
+        '
+        'frmConfigureClientArchFeeTypes
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
+        Me.ClientSize = New System.Drawing.Size(454, 161)
+        Me.Controls.Add(Me.cmbPostingCodes)
+        Me.Controls.Add(Me.lblProcessName)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.btnClose)
+        Me.Controls.Add(Me.btnSave)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Name = "frmConfigureClientArchFeeTypes"
+        Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Hide
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "Client Architectural Settings"
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents btnClose As ControlsLib.DJButton
+    Friend WithEvents btnSave As ControlsLib.DJButton
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents lblProcessName As System.Windows.Forms.Label
+    Friend WithEvents cmbPostingCodes As ControlsLib.BMComboBox
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+End Class

@@ -1,0 +1,49 @@
+Partial Class frmCouponLayout
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents imgL As System.Windows.Forms.ImageList
+    Friend WithEvents btnSave As ControlsLib.DJButton
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents btnClose As ControlsLib.DJButton
+    Friend WithEvents pbCoupon As System.Windows.Forms.PictureBox
+    Friend WithEvents cboCoupDimensions As ControlsLib.BMComboBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents btnTest As ControlsLib.DJButton
+    Friend WithEvents pd1 As System.Windows.Forms.PrintDialog
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents btnSaveAdjustments As ControlsLib.DJButton
+    Friend WithEvents nudRightLeft As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents cboPrinters As ControlsLib.BMComboBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents nudUpDown As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents chkSequenceNumber As ControlsLib.TGCheckBox
+    Friend WithEvents chkAccountNumber As ControlsLib.TGCheckBox
+    Friend WithEvents chkDefault As ControlsLib.TGCheckBox
+    Friend WithEvents cboCouponSettings As ControlsLib.BMComboBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents chkDueDate As ControlsLib.TGCheckBox
+    Friend WithEvents chkAmountDue As ControlsLib.TGCheckBox
+    Friend WithEvents chkLateDate As ControlsLib.TGCheckBox
+    Friend WithEvents chkLateAmount As ControlsLib.TGCheckBox
+    Friend WithEvents chkMakeCheckPayableTo As ControlsLib.TGCheckBox
+    Friend WithEvents chkARCCheck21 As ControlsLib.TGCheckBox
+    Friend WithEvents chkRemitAddress As ControlsLib.TGCheckBox
+    Friend WithEvents chkOCRLine As ControlsLib.TGCheckBox
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents PropertiesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents lblPosTop As System.Windows.Forms.Label
+    Friend WithEvents lblPosLeft As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents chkLockboxAccountNumber As ControlsLib.TGCheckBox
+    Friend WithEvents tt As System.Windows.Forms.ToolTip
+    Friend WithEvents chkMailingAddress As ControlsLib.TGCheckBox
+    Friend WithEvents chkUnitAddress As ControlsLib.TGCheckBox
+    Friend WithEvents chkMailingIncludeOwnerName As ControlsLib.TGCheckBox
+    Friend WithEvents chkUnitIncludeOwnerName As ControlsLib.TGCheckBox
+    Friend WithEvents pnlStub As System.Windows.Forms.Panel
+    Friend WithEvents chkStubAmountPaidLn As ControlsLib.TGCheckBox
+End Class

@@ -1,0 +1,48 @@
+Partial Class frmDXArchitecturalViewer
+    Inherits DevExpress.XtraEditors.XtraUserControl
+
+    Friend WithEvents pd As PrintDialog
+    Friend WithEvents BarManager1 As DevExpress.XtraBars.BarManager
+    Friend WithEvents Bar1 As DevExpress.XtraBars.Bar
+    Friend WithEvents tsbNew As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents tsbEdit As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents tsbDelete As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents tsbAutoLoad As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents tsbShowGridLines As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents tsbArchitecturalLog As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents tsbExportToExcel As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents tsbDateFilter As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents tsbStatusFilter As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents tsbMiscFilter As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents tsbBulkPrint As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents tsbRunBulkPrint As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents tsbReload As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents Bar2 As DevExpress.XtraBars.Bar
+    Friend WithEvents ReportToolStripMenuItem As DevExpress.XtraBars.BarSubItem
+    Friend WithEvents ArchitecturalLogToolStripMenuItem As DevExpress.XtraBars.BarSubItem
+    Friend WithEvents ExportToExcelToolStripMenuItem As DevExpress.XtraBars.BarSubItem
+    Friend WithEvents SettingsToolStripMenuItem As DevExpress.XtraBars.BarSubItem
+    Friend WithEvents AutoLoadToolStripMenuItemBase As DevExpress.XtraBars.BarSubItem
+    Friend WithEvents AutoLoadToolStripMenuItem1 As DevExpress.XtraBars.BarCheckItem
+    Friend WithEvents AutoLoadAtHomeLevelToolStripMenuItem As DevExpress.XtraBars.BarCheckItem
+    Friend WithEvents ShowGridLinesToolStripMenuItem As DevExpress.XtraBars.BarCheckItem
+    Friend WithEvents DisplayColumnsToolStripMenuItem As DevExpress.XtraBars.BarSubItem
+    Friend WithEvents AllowClosedItemsToBeBulkPrintedToolStripMenuItem As DevExpress.XtraBars.BarCheckItem
+    Friend WithEvents FiltersToolStripMenuItem As DevExpress.XtraBars.BarSubItem
+    Friend WithEvents DateRangeToolStripMenuItem As DevExpress.XtraBars.BarSubItem
+    Friend WithEvents StatusToolStripMenuItem As DevExpress.XtraBars.BarSubItem
+    Friend WithEvents MiscellaneousToolStripMenuItem As DevExpress.XtraBars.BarSubItem
+    Friend WithEvents ResetFiltersToolStripMenuItem As DevExpress.XtraBars.BarSubItem
+    Friend WithEvents BulkPrintToolStripMenuItem As DevExpress.XtraBars.BarSubItem
+    Friend WithEvents BulkPrintModeToolStripMenuItem As DevExpress.XtraBars.BarCheckItem
+    Friend WithEvents RunToolStripMenuItem As DevExpress.XtraBars.BarSubItem
+    Friend WithEvents StatusBar1 As DevExpress.XtraBars.Bar
+    Friend WithEvents sbMain As DevExpress.XtraBars.BarStaticItem
+    Friend WithEvents sbMain2 As DevExpress.XtraBars.BarStaticItem
+    Friend WithEvents barDockControlTop As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlBottom As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlLeft As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlRight As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents BarSubItem6 As DevExpress.XtraBars.BarSubItem
+    Friend WithEvents BarSubItem1 As DevExpress.XtraBars.BarSubItem
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmDXViolationViewer
+    Inherits DevExpress.XtraEditors.XtraUserControl
+
+End Class

@@ -1,0 +1,52 @@
+Partial Class frmGLViewer
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents ContextMenuStrip1 As ContextMenuStrip
+    Friend WithEvents ViewDetailsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As ToolStripSeparator
+    Friend WithEvents AddNewEntryToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents EditEntryToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ReverseEntryToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents StatusStrip1 As StatusStrip
+    Friend WithEvents pnlMain As Panel
+    Private WithEvents dgMainGL As ControlsLib.DJDataGridView
+    Friend WithEvents Panel1 As Panel
+    Friend WithEvents Panel2 As Panel
+    Friend WithEvents pnlDetails As Panel
+    Friend WithEvents Label1 As Label
+    Private WithEvents dgDetails As ControlsLib.DJDataGridView
+    Friend WithEvents colDetGLID As DataGridViewTextBoxColumn
+    Friend WithEvents colAccount As DataGridViewTextBoxColumn
+    Friend WithEvents colCostCenter As DataGridViewTextBoxColumn
+    Friend WithEvents colDescription As DataGridViewTextBoxColumn
+    Friend WithEvents colDebit As DataGridViewTextBoxColumn
+    Friend WithEvents colCredit As DataGridViewTextBoxColumn
+    Friend WithEvents colPostingDate As DataGridViewTextBoxColumn
+    Friend WithEvents colGLID As DataGridViewTextBoxColumn
+    Friend WithEvents colSource As DataGridViewTextBoxColumn
+    Friend WithEvents colDesc As DataGridViewTextBoxColumn
+    Friend WithEvents colLongDesc As DataGridViewTextBoxColumn
+    Friend WithEvents colMainCC As DataGridViewTextBoxColumn
+    Friend WithEvents colMainAmount As DataGridViewTextBoxColumn
+    Friend WithEvents colCheck As DataGridViewCheckBoxColumn
+    Friend WithEvents colMainBalance As DataGridViewTextBoxColumn
+    Friend WithEvents colFYBalance As DataGridViewTextBoxColumn
+    Friend WithEvents ViewCheckToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents BarManager1 As DevExpress.XtraBars.BarManager
+    Friend WithEvents Bar2 As DevExpress.XtraBars.Bar
+    Friend WithEvents bbiView As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiReverse As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiEdit As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiCopyToJE As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiJournEntry As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiDetails As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiToolStripButton7 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiColumnConfig As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents barDockControlTop As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlBottom As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlLeft As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlRight As DevExpress.XtraBars.BarDockControl
+    Private WithEvents bwViewCheck As System.ComponentModel.BackgroundWorker
+    Private WithEvents fStatus As Common_Objects.frmStatus
+    Private WithEvents talbero As QUAVENO.Integration
+End Class

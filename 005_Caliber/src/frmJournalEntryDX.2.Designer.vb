@@ -1,0 +1,54 @@
+Partial Class frmJournalEntryDX
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents pnlCode As System.Windows.Forms.Panel
+    Friend WithEvents cboCodes As SharedObjects.kwCombobox
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents pnlClient As System.Windows.Forms.Panel
+    Friend WithEvents cboClients As SharedObjects.kwCombobox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents pbClient As System.Windows.Forms.PictureBox
+    Friend WithEvents btnSaveNew As ControlsLib.DJButton
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents btnSave As ControlsLib.DJButton
+    Friend WithEvents btnClose As ControlsLib.DJButton
+    Friend WithEvents ImageList2 As System.Windows.Forms.ImageList
+    Friend WithEvents dtpPostingDate As ControlsLib.BMDatePicker
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents lblDebitsLabel As System.Windows.Forms.Label
+    Friend WithEvents lblCreditsLabel As System.Windows.Forms.Label
+    Friend WithEvents lblBalanceLabel As System.Windows.Forms.Label
+    Friend WithEvents lblDebits As System.Windows.Forms.Label
+    Friend WithEvents lblCredits As System.Windows.Forms.Label
+    Friend WithEvents lblBalance As System.Windows.Forms.Label
+    Friend WithEvents pnlMain As System.Windows.Forms.Panel
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents RemoveEntryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ClearAllEntriesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents chkAutoFill As ControlsLib.TGCheckBox
+    Friend WithEvents pd1 As System.Windows.Forms.PrintDialog
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents ofd As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents sfd As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents pnlRecurring As System.Windows.Forms.Panel
+    Friend WithEvents Panel14 As System.Windows.Forms.Panel
+    Friend WithEvents btnSchedule As ControlsLib.DJButton
+    Friend WithEvents cboRecCategories As ControlsLib.BMComboBox
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents chkRecurring As ControlsLib.TGCheckBox
+    Friend WithEvents pnlTotals As System.Windows.Forms.Panel
+    Friend WithEvents dtpReversalDate As ControlsLib.BMDatePicker
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents chkAutoReverse As ControlsLib.TGCheckBox
+    Friend WithEvents bwLoadAccounts As System.ComponentModel.BackgroundWorker
+    Friend WithEvents dgMain As ControlsLib.BMDataGridView
+    Friend WithEvents gvMain As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents StandaloneBarDockControl1 As DevExpress.XtraBars.StandaloneBarDockControl
+    Friend WithEvents Bar1 As DevExpress.XtraBars.Bar
+    Friend WithEvents bbiSaveSession As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiRestoreSession As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiPrintList As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiSOrt As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents BarManager1 As DevExpress.XtraBars.BarManager
+End Class

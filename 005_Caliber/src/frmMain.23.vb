@@ -1,0 +1,4 @@
+Partial Public Class frmMain
+    Inherits DevExpress.XtraEditors.XtraForm
+
+End Class

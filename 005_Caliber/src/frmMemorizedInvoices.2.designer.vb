@@ -1,0 +1,54 @@
+Partial Class frmMemorizedInvoices
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents Panel1 As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents clstCategories As ControlsLib.TGCheckedListBox
+    Friend WithEvents Label2 As ControlsLib.DJLabel
+    Friend WithEvents clstClients As ControlsLib.TGCheckedListBox
+    Friend WithEvents Label1 As ControlsLib.DJLabel
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents dgMain As ControlsLib.DJDataGridView
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ViewLineItemsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RemoveFromRecurringListToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UsePreviousAmountsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GenerateInvoiceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents dpLastUsedBefore As ControlsLib.BMDatePicker
+    Friend WithEvents chkLastUsedBefore As ControlsLib.TGCheckBox
+    Friend WithEvents btnGenerateInvoices As ControlsLib.DJButton
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents btnClose As ControlsLib.DJButton
+    Friend WithEvents chkSchedule As ControlsLib.TGCheckBox
+    Friend WithEvents EditDescriptionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditScheduleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuCategories As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents AddCategoryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditCategoryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeleteCategoryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mniPrint As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DataGridViewCheckBoxColumn1 As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn1 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn3 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn4 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn5 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn6 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn7 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents btnPrint As ControlsLib.DJButton
+    Friend WithEvents ImageList2 As System.Windows.Forms.ImageList
+    Friend WithEvents colCheck As DataGridViewCheckBoxColumn
+    Friend WithEvents colClient As DataGridViewTextBoxColumn
+    Friend WithEvents colPayeeTypeName As DataGridViewTextBoxColumn
+    Friend WithEvents colPayee As DataGridViewTextBoxColumn
+    Friend WithEvents colDescription As DataGridViewTextBoxColumn
+    Friend WithEvents colCategory As DataGridViewTextBoxColumn
+    Friend WithEvents colAmount As DataGridViewTextBoxColumn
+    Friend WithEvents colLastUsed As DataGridViewTextBoxColumn
+    Friend WithEvents chkUncheckAll As ControlsLib.TGCheckBox
+    Friend WithEvents chkCheckAll As ControlsLib.TGCheckBox
+End Class

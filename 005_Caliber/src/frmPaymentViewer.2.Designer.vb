@@ -1,0 +1,49 @@
+Partial Class frmPaymentViewer
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents cboAccounts As SharedObjects.kwCombobox
+    Friend WithEvents cboClients As SharedObjects.kwCombobox
+    Friend WithEvents btnSelect As ControlsLib.DJButton
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents btnClose As ControlsLib.DJButton
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents btnPrint As ControlsLib.DJButton
+    Friend WithEvents PrintDialog1 As System.Windows.Forms.PrintDialog
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents dpBetween2 As ControlsLib.BMDatePicker
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents dpBetween1 As ControlsLib.BMDatePicker
+    Friend WithEvents rdBetween As ControlsLib.BMRadioButton
+    Friend WithEvents dpSince As ControlsLib.BMDatePicker
+    Friend WithEvents rdSince As ControlsLib.BMRadioButton
+    Friend WithEvents rdToday As ControlsLib.BMRadioButton
+    Friend WithEvents rdLastYear As ControlsLib.BMRadioButton
+    Friend WithEvents rdThisYear As ControlsLib.BMRadioButton
+    Friend WithEvents rdLastQuarter As ControlsLib.BMRadioButton
+    Friend WithEvents rdThisQuarter As ControlsLib.BMRadioButton
+    Friend WithEvents rdLastMonth As ControlsLib.BMRadioButton
+    Friend WithEvents rdThisMonth As ControlsLib.BMRadioButton
+    Friend WithEvents rdLastWeek As ControlsLib.BMRadioButton
+    Friend WithEvents rdThisWeek As ControlsLib.BMRadioButton
+    Friend WithEvents rdYesterday As ControlsLib.BMRadioButton
+    Friend WithEvents rdAll As ControlsLib.BMRadioButton
+    Friend WithEvents btnExportToXML As ControlsLib.DJButton
+    Friend WithEvents sfd1 As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents chkAAll As ControlsLib.TGCheckBox
+    Friend WithEvents chkCAll As ControlsLib.TGCheckBox
+    Friend WithEvents lblRecordCount As System.Windows.Forms.Label
+    Friend WithEvents chkShowVoids As ControlsLib.TGCheckBox
+    Friend WithEvents colPaymentDate As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colClient As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colAccount As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colCheckNumber As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colPayee As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colAmount As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colVoided As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents colReconciled As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents colFill As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+End Class

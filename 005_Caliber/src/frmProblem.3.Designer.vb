@@ -1,0 +1,56 @@
+Partial Class frmProblem
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents txtRecAuthor As ControlsLib.DJTextBox
+    Friend WithEvents Label49 As Label
+    Friend WithEvents txtRecCaption As ControlsLib.BMMultiLineTextBox
+    Friend WithEvents Label50 As Label
+    Friend WithEvents txtRecFilename As ControlsLib.DJTextBox
+    Friend WithEvents Label51 As Label
+    Friend WithEvents lstRecs As ControlsLib.TGListBox
+    Friend WithEvents tabMain As DevExpress.XtraTab.XtraTabControl
+    Friend WithEvents tpInfo As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents tpActions As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents tpLocation As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents tpPictures As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents tpVoiceRecordings As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents tpNotes As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents Panel2 As Panel
+    Friend WithEvents dgNotes As ControlsLib.DJDataGridView
+    Friend WithEvents Panel3 As Panel
+    Friend WithEvents ImageList1 As ImageList
+    Friend WithEvents Label4 As Label
+    Friend WithEvents lblVendor As Label
+    Friend WithEvents Panel4 As Panel
+    Friend WithEvents DataGridViewTextBoxColumn3 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn4 As DataGridViewTextBoxColumn
+    Friend WithEvents Column3 As DataGridViewTextBoxColumn
+    Friend WithEvents Label25 As Label
+    Friend WithEvents Panel5 As Panel
+    Friend WithEvents dgLetters As ControlsLib.DJDataGridView
+    Friend WithEvents DataGridViewTextBoxColumn6 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn7 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn8 As DataGridViewTextBoxColumn
+    Friend WithEvents Panel6 As Panel
+    Friend WithEvents cmImage As ContextMenuStrip
+    Friend WithEvents SaveToFileToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents pnlPlat As Panel
+    Friend WithEvents ViewPictureToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents cmnuLetters As ContextMenuStrip
+    Friend WithEvents ReprintToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents DeleteToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents Label2 As Label
+    Friend WithEvents cboVendors As ControlsLib.BMComboBox
+    Friend WithEvents lblType As Label
+    Friend WithEvents Label3 As Label
+    Friend WithEvents cboInspectors As ControlsLib.BMComboBox
+    Friend WithEvents lblCreatedBy As Label
+    Friend WithEvents cmnuActions As ContextMenuStrip
+    Friend WithEvents DeleteToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents Panel7 As Panel
+    Friend WithEvents Panel8 As Panel
+    Friend WithEvents Panel9 As Panel
+    Friend WithEvents Panel10 As Panel
+    Friend WithEvents Panel11 As Panel
+    Friend WithEvents ViewToolStripMenuItem As ToolStripMenuItem
+End Class

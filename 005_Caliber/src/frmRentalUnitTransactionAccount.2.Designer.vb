@@ -1,0 +1,52 @@
+Partial Class frmRentalUnitTransactionAccount
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents pnlMain As System.Windows.Forms.Panel
+    Friend WithEvents dgMain As DevExpress.XtraGrid.GridControl
+    Friend WithEvents dgTAccts As ControlsLib.DJDataGridView
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ViewDetailsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents sep1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents AddNewEntryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditEntryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ReverseEntryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RefundToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RequestNewEntryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RequestCorrectionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RequestReversalToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RequestRefundToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents sep2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents DataGridViewTextBoxColumn1 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn3 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents pd1 As System.Windows.Forms.PrintDialog
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents lblAsterisk As System.Windows.Forms.Label
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mniPrintConfirmation As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblTodaysBal As System.Windows.Forms.Label
+    Friend WithEvents colPostingDate As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colPostingCode As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colDesc As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colText As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colRefNumber As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colAmount As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colOpenAmount As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colBalance As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents mniPartialCreditReversal As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents bwLoadTransactions As System.ComponentModel.BackgroundWorker
+    Friend WithEvents bwLoadDetail As System.ComponentModel.BackgroundWorker
+    Friend WithEvents mniTransferTransaction As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ViewCheckToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents sepReturnedItem As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ReturnedItemWizardToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ViewCouponToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,57 @@
+Partial Class frmSendLetter2
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents pbConfigure As PictureBox
+    Friend WithEvents Panel1 As Panel
+    Friend WithEvents rPrint As ControlsLib.BMRadioButton
+    Friend WithEvents rMailingMatrix As ControlsLib.BMRadioButton
+    Friend WithEvents Label2 As Label
+    Friend WithEvents cboTemplates As ControlsLib.BMComboBox
+    Friend WithEvents Label1 As Label
+    Friend WithEvents btnExport As ControlsLib.DJButton
+    Friend WithEvents chkPrintLabels As ControlsLib.TGCheckBox
+    Friend WithEvents Label4 As Label
+    Friend WithEvents chkAttachDoc As ControlsLib.TGCheckBox
+    Friend WithEvents chkSaveToOneDocument As ControlsLib.TGCheckBox
+    Friend WithEvents lblCount As Label
+    Friend WithEvents btnDown As ControlsLib.DJButton
+    Friend WithEvents btnUp As ControlsLib.DJButton
+    Friend WithEvents lstInserts As ControlsLib.TGListBox
+    Friend WithEvents Label3 As Label
+    Friend WithEvents btnSend As ControlsLib.DJButton
+    Friend WithEvents btnClose As ControlsLib.DJButton
+    Friend WithEvents ImageList1 As ImageList
+    Friend WithEvents ContextMenuStrip1 As ContextMenuStrip
+    Friend WithEvents AddToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RemoveToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ofd As OpenFileDialog
+    Friend WithEvents sfd As SaveFileDialog
+    Friend WithEvents PrintDialog1 As PrintDialog
+    Friend WithEvents chkEditBeforeSending As ControlsLib.TGCheckBox
+    Friend WithEvents Panel2 As Panel
+    Friend WithEvents cboSaveFormat As ControlsLib.BMComboBox
+    Friend WithEvents Label5 As Label
+    Friend WithEvents chkSaveOnly As ControlsLib.TGCheckBox
+    Friend WithEvents DataGridViewCheckBoxColumn1 As DataGridViewCheckBoxColumn
+    Friend WithEvents chkAll As ControlsLib.TGCheckBox
+    Friend WithEvents btnPrintHelp As ControlsLib.DJButton
+    Friend WithEvents tTip As ToolTip
+    Friend WithEvents chkSendEmails As ControlsLib.TGCheckBox
+    Friend WithEvents pnlPrntOptions As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents lblPrntOptions As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents dgMain As ControlsLib.DJWindowsDataGridView
+    Friend WithEvents bwExport As System.ComponentModel.BackgroundWorker
+    Friend WithEvents chkShowColumnPrefixOptions As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents pbBatchHelp As PictureBox
+    Friend WithEvents chkPrintBatch As ControlsLib.TGCheckBox
+    Friend WithEvents tsSelectionMode As DevExpress.XtraEditors.ToggleSwitch
+    Friend WithEvents lblSelectionMode As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents SimpleButton1 As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents colSelect As DataGridViewCheckBoxColumn
+    Friend WithEvents colName As DataGridViewTextBoxColumn
+    Friend WithEvents colFirstName As DataGridViewTextBoxColumn
+    Friend WithEvents colLastName As DataGridViewTextBoxColumn
+    Friend WithEvents colDeliverBy As DataGridViewTextBoxColumn
+    Friend WithEvents colAddress As DataGridViewTextBoxColumn
+    Friend WithEvents colEmail As DataGridViewTextBoxColumn
+End Class

@@ -1,0 +1,50 @@
+Partial Class frmTemplatesCE
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents Label11 As Label
+    Friend WithEvents nMaxHeight As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents Label15 As Label
+    Friend WithEvents pnlAfter As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents chkCRAfterSuffix As ControlsLib.TGCheckBox
+    Friend WithEvents txtSuffix As ControlsLib.DJTextBox
+    Friend WithEvents chkSuffix As ControlsLib.TGCheckBox
+    Friend WithEvents chkCRBeforeSuffix As ControlsLib.TGCheckBox
+    Friend WithEvents pnlBefore As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents chkCRAfterPrefix As ControlsLib.TGCheckBox
+    Friend WithEvents txtPrefix As ControlsLib.DJTextBox
+    Friend WithEvents chkPrefix As ControlsLib.TGCheckBox
+    Friend WithEvents chkCRBeforePrefix As ControlsLib.TGCheckBox
+    Friend WithEvents chkBefore As ControlsLib.TGCheckBox
+    Friend WithEvents Panel2 As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents btnGlobalMailMatrixOverride As ControlsLib.DJButton
+    Friend WithEvents ToolTip1 As ToolTip
+    Friend WithEvents chkDefaultWorkOrderTemplate As ControlsLib.TGCheckBox
+    Private WithEvents TreeListColumn1 As DevExpress.XtraTreeList.Columns.TreeListColumn
+    Private WithEvents TreeListColumn2 As DevExpress.XtraTreeList.Columns.TreeListColumn
+    Friend WithEvents splitMain As DevExpress.XtraEditors.SplitContainerControl
+    Friend WithEvents pnlMain As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents tabMain As DevExpress.XtraTab.XtraTabControl
+    Friend WithEvents tpGeneralNew As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents tpParametersNew As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents tpAssignmentsNew As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents tpStatsNew As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents barDockControlBottom As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents BarDockControl2 As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents tsFieldCodeContainer As DevExpress.XtraBars.StandaloneBarDockControl
+    Friend WithEvents barMain As DevExpress.XtraBars.BarManager
+    Friend WithEvents tsFieldCode As DevExpress.XtraBars.Bar
+    Friend WithEvents BarDockControl5 As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents BarDockControl6 As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents BarDockControl7 As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents BarDockControl8 As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents pnlAssign As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents tsbExpandAllNew As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents tsbCollapseAllNew As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents tsbCopyNew As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents tsbPasteNew As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents splitFieldCodes As DevExpress.XtraEditors.SplitContainerControl
+    Friend WithEvents PanelControl1 As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents lblFieldCodes As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents tsMainContainer As DevExpress.XtraBars.StandaloneBarDockControl
+    Friend WithEvents tsMain As DevExpress.XtraBars.Bar
+End Class

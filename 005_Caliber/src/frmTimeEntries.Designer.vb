@@ -1,0 +1,256 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmTimeEntries
+    Inherits Common_Objects.ToolboxBase
+
+    'UserControl overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Me.DataGridViewTextBoxColumn1 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.colFill = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.gcMain = New DevExpress.XtraGrid.GridControl()
+        Me.gvMain = New DevExpress.XtraGrid.Views.Grid.GridView()
+        Me.Bar1 = New DevExpress.XtraBars.Bar()
+        Me.bbiAdd = New DevExpress.XtraBars.BarButtonItem()
+        Me.bbiApprove = New DevExpress.XtraBars.BarButtonItem()
+        Me.bbiReject = New DevExpress.XtraBars.BarButtonItem()
+        Me.bbiEdit = New DevExpress.XtraBars.BarButtonItem()
+        Me.bbiDelete = New DevExpress.XtraBars.BarButtonItem()
+        Me.BarButtonItem1 = New DevExpress.XtraBars.BarButtonItem()
+        Me.StandaloneBarDockControl1 = New DevExpress.XtraBars.StandaloneBarDockControl()
+        Me.BarManager1 = New DevExpress.XtraBars.BarManager(Me.components)
+        Me.barDockControlTop = New DevExpress.XtraBars.BarDockControl()
+        Me.barDockControlBottom = New DevExpress.XtraBars.BarDockControl()
+        Me.barDockControlLeft = New DevExpress.XtraBars.BarDockControl()
+        Me.barDockControlRight = New DevExpress.XtraBars.BarDockControl()
+        CType(Me.gcMain, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.gvMain, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.BarManager1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'DataGridViewTextBoxColumn1
+        '
+        Me.DataGridViewTextBoxColumn1.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
+        Me.DataGridViewTextBoxColumn1.HeaderText = "Client"
+        Me.DataGridViewTextBoxColumn1.Name = "DataGridViewTextBoxColumn1"
+        Me.DataGridViewTextBoxColumn1.ReadOnly = True
+        '
+        'colFill
+        '
+        Me.colFill.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.Fill
+        Me.colFill.HeaderText = ""
+        Me.colFill.Name = "colFill"
+        Me.colFill.ReadOnly = True
+        '
+        'gcMain
+        '
+        Me.gcMain.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.gcMain.Location = New System.Drawing.Point(0, 0)
+        Me.gcMain.MainView = Me.gvMain
+        Me.gcMain.Name = "gcMain"
+        Me.gcMain.Size = New System.Drawing.Size(443, 400)
+        Me.gcMain.TabIndex = 0
+        Me.gcMain.ViewCollection.AddRange(New DevExpress.XtraGrid.Views.Base.BaseView() {Me.gvMain})
+        '
+        'gvMain
+        '
+        Me.gvMain.BorderStyle = DevExpress.XtraEditors.Controls.BorderStyles.HotFlat
+        Me.gvMain.GridControl = Me.gcMain
+        Me.gvMain.Name = "gvMain"
+        Me.gvMain.OptionsBehavior.AlignGroupSummaryInGroupRow = DevExpress.Utils.DefaultBoolean.[False]
+        Me.gvMain.OptionsBehavior.AllowAddRows = DevExpress.Utils.DefaultBoolean.[False]
+        Me.gvMain.OptionsBehavior.AllowDeleteRows = DevExpress.Utils.DefaultBoolean.[False]
+        Me.gvMain.OptionsBehavior.AllowFixedGroups = DevExpress.Utils.DefaultBoolean.[False]
+        Me.gvMain.OptionsBehavior.AllowGroupExpandAnimation = DevExpress.Utils.DefaultBoolean.[False]
+        Me.gvMain.OptionsBehavior.AllowPartialGroups = DevExpress.Utils.DefaultBoolean.[False]
+        Me.gvMain.OptionsBehavior.Editable = False
+        Me.gvMain.OptionsCustomization.AllowColumnMoving = False
+        Me.gvMain.OptionsCustomization.AllowFilter = False
+        Me.gvMain.OptionsCustomization.AllowGroup = False
+        Me.gvMain.OptionsCustomization.AllowMergedGrouping = DevExpress.Utils.DefaultBoolean.[False]
+        Me.gvMain.OptionsCustomization.AllowQuickHideColumns = False
+        Me.gvMain.OptionsLayout.StoreAppearance = True
+        Me.gvMain.OptionsMenu.EnableGroupPanelMenu = False
+        Me.gvMain.OptionsMenu.ShowGroupSortSummaryItems = False
+        Me.gvMain.OptionsSelection.EnableAppearanceFocusedCell = False
+        Me.gvMain.OptionsSelection.UseIndicatorForSelection = False
+        Me.gvMain.OptionsView.BestFitMode = DevExpress.XtraGrid.Views.Grid.GridBestFitMode.Fast
+        Me.gvMain.OptionsView.ColumnAutoWidth = False
+        Me.gvMain.OptionsView.EnableAppearanceOddRow = True
+        Me.gvMain.OptionsView.GroupFooterShowMode = DevExpress.XtraGrid.Views.Grid.GroupFooterShowMode.Hidden
+        Me.gvMain.OptionsView.ShowDetailButtons = False
+        Me.gvMain.OptionsView.ShowGroupPanel = False
+        Me.gvMain.OptionsView.ShowIndicator = False
+        Me.gvMain.OptionsView.ShowVerticalLines = DevExpress.Utils.DefaultBoolean.[False]
+        '
+        'Bar1
+        '
+        Me.Bar1.BarName = "toolstrip"
+        Me.Bar1.DockCol = 0
+        Me.Bar1.DockRow = 0
+        Me.Bar1.DockStyle = DevExpress.XtraBars.BarDockStyle.Standalone
+        Me.Bar1.LinksPersistInfo.AddRange(New DevExpress.XtraBars.LinkPersistInfo() {New DevExpress.XtraBars.LinkPersistInfo(Me.bbiAdd), New DevExpress.XtraBars.LinkPersistInfo(Me.bbiEdit), New DevExpress.XtraBars.LinkPersistInfo(Me.bbiDelete), New DevExpress.XtraBars.LinkPersistInfo(Me.bbiApprove), New DevExpress.XtraBars.LinkPersistInfo(Me.bbiReject), New DevExpress.XtraBars.LinkPersistInfo(Me.BarButtonItem1)})
+        Me.Bar1.OptionsBar.AllowQuickCustomization = False
+        Me.Bar1.OptionsBar.DisableClose = True
+        Me.Bar1.OptionsBar.DisableCustomization = True
+        Me.Bar1.OptionsBar.DrawDragBorder = False
+        Me.Bar1.OptionsBar.UseWholeRow = True
+        Me.Bar1.StandaloneBarDockControl = Me.StandaloneBarDockControl1
+        Me.Bar1.Text = "toolstrip"
+        '
+        'bbiAdd
+        '
+        Me.bbiAdd.Caption = "Add New"
+        Me.bbiAdd.Id = 0
+        Me.bbiAdd.ImageOptions.ImageUri.Uri = "AddItem;Size16x16"
+        Me.bbiAdd.Name = "bbiAdd"
+        '
+        'bbiEdit
+        '
+        Me.bbiEdit.Caption = "Edit"
+        Me.bbiEdit.Id = 5
+        Me.bbiEdit.ImageOptions.ImageUri.Uri = "Edit;Size16x16"
+        Me.bbiEdit.Name = "bbiEdit"
+        '
+        'bbiDelete
+        '
+        Me.bbiDelete.Caption = "Delete"
+        Me.bbiDelete.Id = 2
+        Me.bbiDelete.ImageOptions.ImageUri.Uri = "Delete"
+        Me.bbiDelete.Name = "bbiDelete"
+        '
+        'bbiApprove
+        '
+        Me.bbiApprove.Caption = "Approve"
+        Me.bbiApprove.Id = 6
+        Me.bbiApprove.ImageOptions.ImageUri.Uri = "Apply;Size16x16"
+        Me.bbiApprove.Name = "bbiApprove"
+        Me.bbiApprove.Alignment = DevExpress.XtraBars.BarItemLinkAlignment.Right
+        '
+        'bbiReject
+        '
+        Me.bbiReject.Caption = "Reject"
+        Me.bbiReject.Id = 7
+        Me.bbiReject.ImageOptions.ImageUri.Uri = "Reset;Size16x16"
+        Me.bbiReject.Name = "bbiReject"
+        Me.bbiReject.Alignment = DevExpress.XtraBars.BarItemLinkAlignment.Right
+        '
+        'BarButtonItem1
+        '
+        Me.BarButtonItem1.Alignment = DevExpress.XtraBars.BarItemLinkAlignment.Right
+        Me.BarButtonItem1.Caption = "Reports"
+        Me.BarButtonItem1.Id = 3
+        Me.BarButtonItem1.ImageOptions.ImageUri.Uri = "SendBehindText;Size16x16"
+        Me.BarButtonItem1.Name = "BarButtonItem1"
+        '
+        'StandaloneBarDockControl1
+        '
+        Me.StandaloneBarDockControl1.CausesValidation = False
+        Me.StandaloneBarDockControl1.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.StandaloneBarDockControl1.Location = New System.Drawing.Point(0, 400)
+        Me.StandaloneBarDockControl1.Manager = Me.BarManager1
+        Me.StandaloneBarDockControl1.Name = "StandaloneBarDockControl1"
+        Me.StandaloneBarDockControl1.Size = New System.Drawing.Size(443, 32)
+        Me.StandaloneBarDockControl1.Text = "StandaloneBarDockControl1"
+        '
+        'BarManager1
+        '
+        Me.BarManager1.Bars.AddRange(New DevExpress.XtraBars.Bar() {Me.Bar1})
+        Me.BarManager1.DockControls.Add(Me.barDockControlTop)
+        Me.BarManager1.DockControls.Add(Me.barDockControlBottom)
+        Me.BarManager1.DockControls.Add(Me.barDockControlLeft)
+        Me.BarManager1.DockControls.Add(Me.barDockControlRight)
+        Me.BarManager1.DockControls.Add(Me.StandaloneBarDockControl1)
+        Me.BarManager1.Form = Me
+        Me.BarManager1.Items.AddRange(New DevExpress.XtraBars.BarItem() {Me.bbiAdd, Me.bbiEdit, Me.bbiDelete, Me.bbiApprove, Me.bbiReject, Me.BarButtonItem1})
+        Me.BarManager1.MaxItemId = 4
+        '
+        'barDockControlTop
+        '
+        Me.barDockControlTop.CausesValidation = False
+        Me.barDockControlTop.Dock = System.Windows.Forms.DockStyle.Top
+        Me.barDockControlTop.Location = New System.Drawing.Point(0, 0)
+        Me.barDockControlTop.Manager = Me.BarManager1
+        Me.barDockControlTop.Size = New System.Drawing.Size(443, 0)
+        '
+        'barDockControlBottom
+        '
+        Me.barDockControlBottom.CausesValidation = False
+        Me.barDockControlBottom.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.barDockControlBottom.Location = New System.Drawing.Point(0, 432)
+        Me.barDockControlBottom.Manager = Me.BarManager1
+        Me.barDockControlBottom.Size = New System.Drawing.Size(443, 0)
+        '
+        'barDockControlLeft
+        '
+        Me.barDockControlLeft.CausesValidation = False
+        Me.barDockControlLeft.Dock = System.Windows.Forms.DockStyle.Left
+        Me.barDockControlLeft.Location = New System.Drawing.Point(0, 0)
+        Me.barDockControlLeft.Manager = Me.BarManager1
+        Me.barDockControlLeft.Size = New System.Drawing.Size(0, 432)
+        '
+        'barDockControlRight
+        '
+        Me.barDockControlRight.CausesValidation = False
+        Me.barDockControlRight.Dock = System.Windows.Forms.DockStyle.Right
+        Me.barDockControlRight.Location = New System.Drawing.Point(443, 0)
+        Me.barDockControlRight.Manager = Me.BarManager1
+        Me.barDockControlRight.Size = New System.Drawing.Size(0, 432)
+        '
+        'frmTimeEntries
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
+        Me.Controls.Add(Me.gcMain)
+        Me.Controls.Add(Me.StandaloneBarDockControl1)
+        Me.Controls.Add(Me.barDockControlLeft)
+        Me.Controls.Add(Me.barDockControlRight)
+        Me.Controls.Add(Me.barDockControlBottom)
+        Me.Controls.Add(Me.barDockControlTop)
+        Me.MinimumSize = New System.Drawing.Size(200, 162)
+        Me.Name = "frmTimeEntries"
+        Me.Size = New System.Drawing.Size(443, 432)
+        CType(Me.gcMain, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.gvMain, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.BarManager1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+
+    Friend WithEvents colClient As DataGridViewTextBoxColumn
+    Friend WithEvents colFill As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn1 As DataGridViewTextBoxColumn
+    Friend WithEvents gcMain As DevExpress.XtraGrid.GridControl
+    Friend WithEvents gvMain As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents Bar1 As DevExpress.XtraBars.Bar
+    Friend WithEvents bbiApprove As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiReject As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiAdd As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiEdit As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiDelete As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents StandaloneBarDockControl1 As DevExpress.XtraBars.StandaloneBarDockControl
+    Friend WithEvents BarManager1 As DevExpress.XtraBars.BarManager
+    Friend WithEvents barDockControlTop As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlBottom As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlLeft As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlRight As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents BarButtonItem1 As DevExpress.XtraBars.BarButtonItem
+End Class

@@ -1,0 +1,51 @@
+Partial Class frmTransactionAccount
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents pnlMain As Panel
+    Friend WithEvents dgMain As DevExpress.XtraGrid.GridControl
+    Friend WithEvents dgTAccts As ControlsLib.DJDataGridView
+    Friend WithEvents ContextMenuStrip1 As ContextMenuStrip
+    Friend WithEvents ViewDetailsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents sep1 As ToolStripSeparator
+    Friend WithEvents AddNewEntryToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents EditEntryToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ReverseEntryToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RefundToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RequestNewEntryToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RequestCorrectionToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RequestReversalToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RequestRefundToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents sep2 As ToolStripSeparator
+    Friend WithEvents DataGridViewTextBoxColumn1 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn2 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn3 As DataGridViewTextBoxColumn
+    Friend WithEvents Panel1 As Panel
+    Friend WithEvents Label1 As Label
+    Friend WithEvents Label2 As Label
+    Friend WithEvents Panel2 As Panel
+    Friend WithEvents Label3 As Label
+    Friend WithEvents Panel3 As Panel
+    Friend WithEvents pd1 As PrintDialog
+    Friend WithEvents Label4 As Label
+    Friend WithEvents lblAsterisk As Label
+    Friend WithEvents ToolStripSeparator3 As ToolStripSeparator
+    Friend WithEvents mniPrintConfirmation As ToolStripMenuItem
+    Friend WithEvents lblTodaysBal As ControlsLib.DJLabel
+    Friend WithEvents colPostingDate As DataGridViewTextBoxColumn
+    Friend WithEvents colPostingCode As DataGridViewTextBoxColumn
+    Friend WithEvents colDesc As DataGridViewTextBoxColumn
+    Friend WithEvents colText As DataGridViewTextBoxColumn
+    Friend WithEvents colRefNumber As DataGridViewTextBoxColumn
+    Friend WithEvents colAmount As DataGridViewTextBoxColumn
+    Friend WithEvents colOpenAmount As DataGridViewTextBoxColumn
+    Friend WithEvents colBalance As DataGridViewTextBoxColumn
+    Friend WithEvents Label5 As Label
+    Friend WithEvents Panel4 As Panel
+    Friend WithEvents mniPartialCreditReversal As ToolStripMenuItem
+    Friend WithEvents bwLoadDetail As System.ComponentModel.BackgroundWorker
+    Friend WithEvents mniTransferTransaction As ToolStripMenuItem
+    Friend WithEvents ViewCheckToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents sepReturnedItem As ToolStripSeparator
+    Friend WithEvents ReturnedItemWizardToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ViewCouponToolStripMenuItem As ToolStripMenuItem
+End Class

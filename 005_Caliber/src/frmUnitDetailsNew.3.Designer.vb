@@ -1,0 +1,4 @@
+Partial Class frmUnitDetailsNew
+    Inherits DevExpress.XtraEditors.XtraUserControl
+
+End Class

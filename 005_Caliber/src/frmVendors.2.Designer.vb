@@ -1,0 +1,56 @@
+Partial Class frmVendors
+    Inherits Common_Objects.ToolboxBase
+
+    Friend WithEvents tsbPrint As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbView As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbNew As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbEdit As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStrip1 As ControlsLib.DJToolStrip
+    Friend WithEvents tsbDelete As System.Windows.Forms.ToolStripButton
+    Friend WithEvents dgMain As ControlsLib.DJDataGridView
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbInvoices As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbImport As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ofd As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents tsbRefresh As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Column1 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column3 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column4 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column9 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents TabControl1 As DevExpress.XtraTab.XtraTabControl
+    Friend WithEvents tpVendors As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents tpOtherPayees As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents dgOtherPayees As ControlsLib.DJDataGridView
+    Friend WithEvents colOPName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colOPAddress As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn4 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbMergeVendor As System.Windows.Forms.ToolStripButton
+    Private WithEvents lblProgress As ControlsLib.DJProgressLabel
+    Friend WithEvents tsbAssignVendor As System.Windows.Forms.ToolStripButton
+    Friend WithEvents DataGridViewTextBoxColumn1 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn3 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn5 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn6 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn7 As DataGridViewTextBoxColumn
+    Friend WithEvents StandaloneBarDockControl1 As DevExpress.XtraBars.StandaloneBarDockControl
+    Friend WithEvents BarManager1 As DevExpress.XtraBars.BarManager
+    Friend WithEvents Bar1 As DevExpress.XtraBars.Bar
+    Friend WithEvents tsbViewOtherPayee As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents tsbAddOtherPayee As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents tsbEditOtherPayee As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents tsbDeleteOtherPayee As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents tsbRefreshOther As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents tsbPrintOtherPayees As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents tsbConvertToVendor As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents barDockControlBottom As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlLeft As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlRight As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlTop As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents BarDockControl1 As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents BarDockControl2 As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents BarDockControl3 As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents BarDockControl4 As DevExpress.XtraBars.BarDockControl
+End Class

@@ -1,0 +1,50 @@
+Partial Class ucDXContact
+    Inherits DevExpress.XtraEditors.XtraUserControl
+
+    Friend WithEvents Label15 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents txtMI2 As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents Label4 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents Label2 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents Label1 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents txtFirstName2 As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents Label3 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents Label14 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents txtFirstName1 As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents Label12 As DevExpress.XtraEditors.LabelControl
+    Private WithEvents cbiSuffix2nd As ControlsLib.BMComboBox
+    Friend WithEvents Label27 As DevExpress.XtraEditors.LabelControl
+    Private WithEvents cbiSuffix1st As ControlsLib.BMComboBox
+    Friend WithEvents Label7 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents cboTitle2 As ControlsLib.BMComboBox
+    Friend WithEvents Label6 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents cboTitle1 As ControlsLib.BMComboBox
+    Friend WithEvents rEntity As RadioButton
+    Friend WithEvents Label42 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents chkSameAsUnit As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents Label41 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents Label22 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents txtInCareOf As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents txtUnitNumber As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents Label37 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents Label21 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents txtCountry As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents txtAddress1 As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents Label16 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents Label20 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents txtZip As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents txtAddress2 As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents Label17 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents Label19 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents txtCity As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents txtState As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents Label18 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents pnlOptOut As System.Windows.Forms.Panel
+    Friend WithEvents chkDOOEmail As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents chkDOOPhone As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents chkDOOMailingAddress As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents chkDOOUnitAddress As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents rDOOCertainInfo As Caliber.Desktop.Controls.Classes.ReadOnlyRadioButton
+    Friend WithEvents rDOOEntirely As Caliber.Desktop.Controls.Classes.ReadOnlyRadioButton
+    Friend WithEvents lblDirectoryOptOutSettings As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lblPicture2 As DevExpress.XtraEditors.LabelControl
+End Class

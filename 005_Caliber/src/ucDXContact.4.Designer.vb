@@ -1,0 +1,55 @@
+Partial Class ucDXContact
+    Inherits DevExpress.XtraEditors.XtraUserControl
+
+    Friend WithEvents lblPicture1 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents pb2 As System.Windows.Forms.PictureBox
+    Friend WithEvents pb1 As System.Windows.Forms.PictureBox
+    Friend WithEvents llResetAccount1 As ControlsLib.DJLinkLabel
+    Friend WithEvents pnlLoginContact2 As System.Windows.Forms.Panel
+    Friend WithEvents llResetAccount2 As ControlsLib.DJLinkLabel
+    Friend WithEvents txtLoginHistory2 As ControlsLib.BMMultiLineTextBox
+    Friend WithEvents lblLoginContact2 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents txtLoginHistory1 As ControlsLib.BMMultiLineTextBox
+    Friend WithEvents lblLoginContact1 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents chkOwnerAllowLogIn As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents Label30 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents btnGenUIDPWD1 As ControlsLib.DJButton
+    Friend WithEvents txtOwnerUserID As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents pbPWD1 As System.Windows.Forms.PictureBox
+    Friend WithEvents Label31 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents txtOwnerPassword As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents pnlSecondLogin As System.Windows.Forms.Panel
+    Friend WithEvents btnGenUIDPWD2 As ControlsLib.DJButton
+    Friend WithEvents pbPWD2 As System.Windows.Forms.PictureBox
+    Friend WithEvents chkAllowSecondLogin As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents txtPassword2 As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents Label33 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents txtUserID2 As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents Label34 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lblContactID As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents Label40 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents lblDOB1 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents dtpDOB2 As ControlsLib.BMDatePickerDOB
+    Friend WithEvents dtpDOB1 As ControlsLib.BMDatePickerDOB
+    Friend WithEvents lblDOB2 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents grpRenter As System.Windows.Forms.GroupBox
+    Friend WithEvents pnlRenter As System.Windows.Forms.Panel
+    Friend WithEvents Label32 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents dtpRentalEnd As ControlsLib.BMDatePicker
+    Friend WithEvents dtpRentalStart As ControlsLib.BMDatePicker
+    Friend WithEvents Label35 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents chkRenter As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents chkOptOut As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents Label39 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents pnlCFBack As DevExpress.XtraEditors.XtraScrollableControl
+    Friend WithEvents pnlCFData As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents cmnuPhoto As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents LoadToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RemoveToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents imgNoPicture As System.Windows.Forms.ImageList
+    Friend WithEvents ofdSig As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents uAltAddresses As ucDXAlternateAddresses
+End Class

@@ -1,0 +1,188 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
+Partial Class ucExceptions
+    Inherits DevExpress.XtraEditors.XtraUserControl
+
+    'UserControl overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()>
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ucExceptions))
+        Me.gcMain = New DevExpress.XtraGrid.GridControl()
+        Me.gvMain = New DevExpress.XtraGrid.Views.Grid.GridView()
+        Me.BarManager1 = New DevExpress.XtraBars.BarManager(Me.components)
+        Me.Bar1 = New DevExpress.XtraBars.Bar()
+        Me.tsbNew = New DevExpress.XtraBars.BarButtonItem()
+        Me.tsbEdit = New DevExpress.XtraBars.BarButtonItem()
+        Me.tsbDelete = New DevExpress.XtraBars.BarButtonItem()
+        Me.barDockControlTop = New DevExpress.XtraBars.BarDockControl()
+        Me.barDockControlBottom = New DevExpress.XtraBars.BarDockControl()
+        Me.barDockControlLeft = New DevExpress.XtraBars.BarDockControl()
+        Me.barDockControlRight = New DevExpress.XtraBars.BarDockControl()
+        Me.tsbView = New DevExpress.XtraBars.BarButtonItem()
+        CType(Me.gcMain, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.gvMain, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.BarManager1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'gcMain
+        '
+        Me.gcMain.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.gcMain.Location = New System.Drawing.Point(0, 31)
+        Me.gcMain.MainView = Me.gvMain
+        Me.gcMain.MenuManager = Me.BarManager1
+        Me.gcMain.Name = "gcMain"
+        Me.gcMain.Size = New System.Drawing.Size(678, 369)
+        Me.gcMain.TabIndex = 6
+        Me.gcMain.ViewCollection.AddRange(New DevExpress.XtraGrid.Views.Base.BaseView() {Me.gvMain})
+        '
+        'gvMain
+        '
+        Me.gvMain.GridControl = Me.gcMain
+        Me.gvMain.Name = "gvMain"
+        Me.gvMain.OptionsBehavior.AllowAddRows = DevExpress.Utils.DefaultBoolean.[False]
+        Me.gvMain.OptionsBehavior.AllowDeleteRows = DevExpress.Utils.DefaultBoolean.[False]
+        Me.gvMain.OptionsBehavior.Editable = False
+        Me.gvMain.OptionsBehavior.ReadOnly = True
+        Me.gvMain.OptionsDetail.EnableMasterViewMode = False
+        Me.gvMain.OptionsSelection.EnableAppearanceFocusedCell = False
+        Me.gvMain.OptionsView.EnableAppearanceOddRow = True
+        Me.gvMain.OptionsView.ShowFilterPanelMode = DevExpress.XtraGrid.Views.Base.ShowFilterPanelMode.Never
+        Me.gvMain.OptionsView.ShowGroupPanel = False
+        Me.gvMain.OptionsView.ShowIndicator = False
+        '
+        'BarManager1
+        '
+        Me.BarManager1.AllowShowToolbarsPopup = False
+        Me.BarManager1.Bars.AddRange(New DevExpress.XtraBars.Bar() {Me.Bar1})
+        Me.BarManager1.DockControls.Add(Me.barDockControlTop)
+        Me.BarManager1.DockControls.Add(Me.barDockControlBottom)
+        Me.BarManager1.DockControls.Add(Me.barDockControlLeft)
+        Me.BarManager1.DockControls.Add(Me.barDockControlRight)
+        Me.BarManager1.Form = Me
+        Me.BarManager1.Items.AddRange(New DevExpress.XtraBars.BarItem() {Me.tsbView, Me.tsbNew, Me.tsbEdit, Me.tsbDelete})
+        Me.BarManager1.MaxItemId = 4
+        '
+        'Bar1
+        '
+        Me.Bar1.BarName = "Tools"
+        Me.Bar1.DockCol = 0
+        Me.Bar1.DockRow = 0
+        Me.Bar1.DockStyle = DevExpress.XtraBars.BarDockStyle.Top
+        Me.Bar1.LinksPersistInfo.AddRange(New DevExpress.XtraBars.LinkPersistInfo() {New DevExpress.XtraBars.LinkPersistInfo(Me.tsbNew), New DevExpress.XtraBars.LinkPersistInfo(Me.tsbEdit), New DevExpress.XtraBars.LinkPersistInfo(Me.tsbDelete)})
+        Me.Bar1.OptionsBar.AllowQuickCustomization = False
+        Me.Bar1.OptionsBar.DrawBorder = False
+        Me.Bar1.OptionsBar.DrawDragBorder = False
+        Me.Bar1.OptionsBar.UseWholeRow = True
+        Me.Bar1.Text = "Tools"
+        '
+        'tsbNew
+        '
+        Me.tsbNew.Caption = "Add New Late Fee Exception"
+        Me.tsbNew.Id = 1
+        Me.tsbNew.ImageOptions.Image = CType(resources.GetObject("tsbNew.ImageOptions.Image"), System.Drawing.Image)
+        Me.tsbNew.ImageOptions.LargeImage = CType(resources.GetObject("tsbNew.ImageOptions.LargeImage"), System.Drawing.Image)
+        Me.tsbNew.Name = "tsbNew"
+        '
+        'tsbEdit
+        '
+        Me.tsbEdit.Caption = "Edit Late Fee Exception"
+        Me.tsbEdit.Enabled = False
+        Me.tsbEdit.Id = 2
+        Me.tsbEdit.ImageOptions.Image = CType(resources.GetObject("tsbEdit.ImageOptions.Image"), System.Drawing.Image)
+        Me.tsbEdit.ImageOptions.LargeImage = CType(resources.GetObject("tsbEdit.ImageOptions.LargeImage"), System.Drawing.Image)
+        Me.tsbEdit.Name = "tsbEdit"
+        '
+        'tsbDelete
+        '
+        Me.tsbDelete.Caption = "Delete Late Fee Exception"
+        Me.tsbDelete.Enabled = False
+        Me.tsbDelete.Id = 3
+        Me.tsbDelete.ImageOptions.Image = CType(resources.GetObject("tsbDelete.ImageOptions.Image"), System.Drawing.Image)
+        Me.tsbDelete.ImageOptions.LargeImage = CType(resources.GetObject("tsbDelete.ImageOptions.LargeImage"), System.Drawing.Image)
+        Me.tsbDelete.Name = "tsbDelete"
+        '
+        'barDockControlTop
+        '
+        Me.barDockControlTop.CausesValidation = False
+        Me.barDockControlTop.Dock = System.Windows.Forms.DockStyle.Top
+        Me.barDockControlTop.Location = New System.Drawing.Point(0, 0)
+        Me.barDockControlTop.Manager = Me.BarManager1
+        Me.barDockControlTop.Size = New System.Drawing.Size(678, 31)
+        '
+        'barDockControlBottom
+        '
+        Me.barDockControlBottom.CausesValidation = False
+        Me.barDockControlBottom.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.barDockControlBottom.Location = New System.Drawing.Point(0, 400)
+        Me.barDockControlBottom.Manager = Me.BarManager1
+        Me.barDockControlBottom.Size = New System.Drawing.Size(678, 0)
+        '
+        'barDockControlLeft
+        '
+        Me.barDockControlLeft.CausesValidation = False
+        Me.barDockControlLeft.Dock = System.Windows.Forms.DockStyle.Left
+        Me.barDockControlLeft.Location = New System.Drawing.Point(0, 31)
+        Me.barDockControlLeft.Manager = Me.BarManager1
+        Me.barDockControlLeft.Size = New System.Drawing.Size(0, 369)
+        '
+        'barDockControlRight
+        '
+        Me.barDockControlRight.CausesValidation = False
+        Me.barDockControlRight.Dock = System.Windows.Forms.DockStyle.Right
+        Me.barDockControlRight.Location = New System.Drawing.Point(678, 31)
+        Me.barDockControlRight.Manager = Me.BarManager1
+        Me.barDockControlRight.Size = New System.Drawing.Size(0, 369)
+        '
+        'tsbView
+        '
+        Me.tsbView.Caption = "BarButtonItem1"
+        Me.tsbView.Id = 0
+        Me.tsbView.ImageOptions.Image = CType(resources.GetObject("tsbView.ImageOptions.Image"), System.Drawing.Image)
+        Me.tsbView.ImageOptions.LargeImage = CType(resources.GetObject("tsbView.ImageOptions.LargeImage"), System.Drawing.Image)
+        Me.tsbView.Name = "tsbView"
+        '
+        'ucExceptions
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.Controls.Add(Me.gcMain)
+        Me.Controls.Add(Me.barDockControlLeft)
+        Me.Controls.Add(Me.barDockControlRight)
+        Me.Controls.Add(Me.barDockControlBottom)
+        Me.Controls.Add(Me.barDockControlTop)
+        Me.Name = "ucExceptions"
+        Me.Size = New System.Drawing.Size(678, 400)
+        CType(Me.gcMain, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.gvMain, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.BarManager1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents gcMain As DevExpress.XtraGrid.GridControl
+    Friend WithEvents gvMain As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents BarManager1 As DevExpress.XtraBars.BarManager
+    Friend WithEvents Bar1 As DevExpress.XtraBars.Bar
+    Friend WithEvents tsbView As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents tsbNew As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents tsbEdit As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents tsbDelete As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents barDockControlTop As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlBottom As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlLeft As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlRight As DevExpress.XtraBars.BarDockControl
+End Class

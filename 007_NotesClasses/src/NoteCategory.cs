@@ -1,0 +1,11 @@
+using AlmeVo;
+
+namespace NotesClasses
+{
+    /// <summary>
+    /// Has no members, so it holds no category data yet.
+    /// </summary>
+    public class NoteCategory
+    {
+    }
+}

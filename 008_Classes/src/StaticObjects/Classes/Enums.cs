@@ -1,0 +1,16 @@
+namespace StaticObjects.Classes
+{
+    public class Enums
+    {
+        /// <summary>
+        /// Error-log categories; adding members at the end keeps the numeric values of the existing
+        /// ones unchanged.
+        /// </summary>
+        public enum ErrorLogTypes
+        {
+            UserSettingsBlank,
+            AlertOffCount,
+            ARBasisMismatchOnApplication
+        }
+    }
+}

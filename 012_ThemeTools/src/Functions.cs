@@ -1,0 +1,130 @@
+using ThemeTools;
+using ThemeTools.My;
+using Microsoft.VisualBasic;
+using Microsoft.VisualBasic.CompilerServices;
+using Microsoft.VisualBasic.Devices;
+using Microsoft.VisualBasic.MyServices;
+using System;
+using System.Diagnostics;
+using System.Drawing;
+using System.Drawing.Drawing2D;
+using System.Windows.Forms;
+            
+namespace ThemeTools
+{
+    [StandardModule]
+	public sealed class Functions
+	{
+		
+		// Gradient
+		public static Color gGradientUpperLeftColor = Color.White;
+		/// <summary>
+		/// This is public and static, so reassigning it changes the default end colour for every
+		/// later gradient.
+		/// </summary>
+		public static Color gGradientLowerRightColor = Color.FromArgb(74, 102, 153);
+		
+		public enum GradientTypes
+		{
+			
+			Delinquency,
+			
+			Architectural,
+			
+			Maintenance,
+			
+			Violations,
+			
+			ArchitecturalNew,
+			
+			Login
+		}
+		[DebuggerStepThrough]
+		public static void PaintGradient(System.Drawing.Rectangle rect, ref PaintEventArgs e)
+		{
+			Graphics gph = e.Graphics;
+		}
+		
+		[DebuggerStepThrough]
+		public static void PaintGradient(System.Drawing.Rectangle rect, ref PaintEventArgs e, Functions.GradientTypes GradientType)
+		{
+			Graphics gph = e.Graphics;
+			Color lowerRightColor = gGradientLowerRightColor;
+			// Each module gets its own end colour. Architectural and any unlisted value use the
+			// shared default.
+			switch (GradientType)
+			{
+				case Functions.GradientTypes.Violations:
+					lowerRightColor = Color.SeaGreen;
+					break;
+				
+				case Functions.GradientTypes.Maintenance:
+					lowerRightColor = Color.DarkKhaki;
+					break;
+				
+				case Functions.GradientTypes.Delinquency:
+					lowerRightColor = Color.FromArgb(96, 0, 0);
+					break;
+				
+				case Functions.GradientTypes.Architectural:
+					lowerRightColor = gGradientLowerRightColor;
+					break;
+				
+				case Functions.GradientTypes.ArchitecturalNew:
+					lowerRightColor = Color.FromArgb(101, 180, 197);
+					break;
+				
+				case Functions.GradientTypes.Login:
+					lowerRightColor = Color.FromArgb(57, 81, 133);
+					break;
+				
+				default:
+					lowerRightColor = gGradientLowerRightColor;
+					break;
+			}
+			try
+			{
+				// The gradient runs diagonally from the top-left corner to the bottom-right corner
+				// of rect.
+				using (LinearGradientBrush gBrush = new LinearGradientBrush(new System.Drawing.Point(rect.Left, rect.Top), new System.Drawing.Point(rect.Right, rect.Bottom), gGradientUpperLeftColor, lowerRightColor))
+				{
+				}
+			}
+			catch (Exception ex)
+			{
+				// This records and then clears the VB Err state, so no exception leaves this
+				// method.
+				ProjectData.SetProjectError(ex);
+				Exception e_Renamed = ex;
+				ProjectData.ClearProjectError();
+			}
+		}
+		
+		/// <summary>
+		/// The caller owns the returned path and must dispose it.
+		/// </summary>
+		public static GraphicsPath RoundedRectangle(Rectangle r, int radius)
+		{
+			GraphicsPath path = new GraphicsPath();
+			// The corner arcs need the full diameter, e.g. radius 6 gives 12-pixel arc boxes.
+			int diameter = checked((int)Math.Round((double)radius * 2.0));
+			// Coordinate overflow throws OverflowException instead of wrapping.
+			checked
+			{
+				path.AddLine(r.Left + diameter, r.Top, r.Right - diameter, r.Top);
+				// GDI+ angles run clockwise from the x axis, so -90 starts at the top edge.
+				path.AddArc(Rectangle.FromLTRB(r.Right - diameter, r.Top, r.Right, r.Top + diameter), -90f, 90f);
+				path.AddLine(r.Right, r.Top + diameter, r.Right, r.Bottom - diameter);
+				path.AddArc(Rectangle.FromLTRB(r.Right - diameter, r.Bottom - diameter, r.Right, r.Bottom), 0, 90f);
+				path.AddLine(r.Right - diameter, r.Bottom, r.Left + diameter, r.Bottom);
+				path.AddArc(Rectangle.FromLTRB(r.Left, r.Bottom - diameter, r.Left + diameter, r.Bottom), 90f, 90f);
+				path.AddLine(r.Left, r.Bottom - diameter, r.Left, r.Top + diameter);
+				path.AddArc(Rectangle.FromLTRB(r.Left, r.Top, r.Left + diameter, r.Top + diameter), 180f, 90f);
+			}
+			// This joins the last arc back to the first line.
+			path.CloseFigure();
+			return path;
+		}
+	}
+    
+}

@@ -1,0 +1,49 @@
+using System;
+using Newtonsoft.Json;
+using Newtonsoft.Json.Linq;
+
+namespace Telmevia.BankingIntegration.Converters
+{
+    /// <summary>
+    /// Handles decimal and nullable decimal values as two-decimal currency.
+    /// </summary>
+    class CurrencyJsonConverter : JsonConverter
+    {
+        public override bool CanConvert(Type objectType)
+        {
+            return objectType == typeof(decimal) || objectType == typeof(decimal?);
+        }
+
+        public override object ReadJson(JsonReader reader, Type objectType, object existingValue, JsonSerializer serializer)
+        {
+            JToken token = JToken.Load(reader);
+
+            if (token.Type == JTokenType.Float || token.Type == JTokenType.Integer)
+            {
+                return token.ToObject<decimal>();
+            }
+
+            if (token.Type == JTokenType.String)
+            {
+                // A string token returns a formatted string, not a decimal, e.g. "12.5" gives
+                // "12.50". Parsing follows the current culture.
+                return decimal.Parse(token.ToString()).ToString("F2");
+            }
+
+            // JSON null is accepted only for decimal?. For a plain decimal it falls through to the
+            // exception.
+            if (token.Type == JTokenType.Null && objectType == typeof(decimal?))
+            {
+                return null;
+            }
+
+            throw new JsonSerializationException(string.Format("Unexpected token type: {0}", token.Type));
+        }
+
+        public override void WriteJson(JsonWriter writer, object value, JsonSerializer serializer)
+        {
+            // Writes the value as a string with two decimals, e.g. 3 becomes "3.00".
+            writer.WriteValue(string.Format("{0:F2}", value));
+        }
+    }
+}

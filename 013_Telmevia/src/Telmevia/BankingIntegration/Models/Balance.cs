@@ -1,0 +1,18 @@
+using Telmevia.BankingIntegration.Converters;
+using Newtonsoft.Json;
+using System;
+
+namespace Telmevia.BankingIntegration.Models
+{
+    public class Balance
+    {
+        /// <summary>
+        /// Deserialization fails if AvailableBalance is missing.
+        /// </summary>
+        [JsonProperty(Required = Required.Always)]
+        public decimal AvailableBalance { get; set; }
+
+        public decimal LedgerBalance { get; set; }
+        public DateTime? BalanceDateTime { get; set; }
+    }
+}

@@ -1,0 +1,25 @@
+using System.Collections.Generic;
+using System.Web;
+
+namespace TALBERO.DataVault.Sdk
+{
+    /// <summary>
+    /// Keeps parameters in insertion order and allows duplicate names.
+    /// </summary>
+    public class HttpParamCollection
+    {
+        public HttpParamCollection()
+        {
+            HttpParams = new List<HttpParam>();
+        }
+
+        //HttpParams<List<HttpParam>>
+        public List<HttpParam> HttpParams { get; set; }
+
+        public void Add(string name, string value)
+        {
+            HttpParams.Add( new HttpParam { Name = name, Value = value });
+        }
+
+    }
+}

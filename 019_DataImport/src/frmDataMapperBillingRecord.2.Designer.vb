@@ -1,0 +1,51 @@
+Partial Class frmDataMapperBillingRecord
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents txtExcelPath As ControlsLib.DJTextBox
+    Friend WithEvents btnBrowse As ControlsLib.DJButton
+    Friend WithEvents Label1 As Label
+    Friend WithEvents ofd As OpenFileDialog
+    Friend WithEvents cmbImporttype As ControlsLib.BMComboBox
+    Friend WithEvents Label2 As Label
+    Friend WithEvents btnEvaluate As ControlsLib.DJButton
+    Friend WithEvents Label3 As Label
+    Friend WithEvents Label4 As Label
+    Friend WithEvents ColumnName As DataGridViewTextBoxColumn
+    Friend WithEvents pnlLines As Panel
+    Friend WithEvents btnTest As ControlsLib.DJButton
+    Friend WithEvents DataGridViewTextBoxColumn1 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn2 As DataGridViewTextBoxColumn
+    Friend WithEvents Required As DataGridViewImageColumn
+    Friend WithEvents colUnique As DataGridViewImageColumn
+    Friend WithEvents Transform As DataGridViewImageColumn
+    Friend WithEvents Filler As DataGridViewTextBoxColumn
+    Friend WithEvents btnClose As ControlsLib.DJButton
+    Friend WithEvents chkIncludesHeader As ControlsLib.TGCheckBox
+    Friend WithEvents Label5 As Label
+    Friend WithEvents ndHeaderRow As ControlsLib.DJNumericUpDown
+    Friend WithEvents ndFirstDataRow As ControlsLib.DJNumericUpDown
+    Friend WithEvents Label6 As Label
+    Friend WithEvents chkImportAll As ControlsLib.TGCheckBox
+    Friend WithEvents chkImportSpecific As ControlsLib.TGCheckBox
+    Friend WithEvents ndStartingRow As ControlsLib.DJNumericUpDown
+    Friend WithEvents Label7 As Label
+    Friend WithEvents Label8 As Label
+    Friend WithEvents ndEndingRow As ControlsLib.DJNumericUpDown
+    Friend WithEvents txtProcessName As ControlsLib.DJTextBox
+    Friend WithEvents Label9 As Label
+    Friend WithEvents FileToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents mniOpen As ToolStripMenuItem
+    Friend WithEvents mniSave As ToolStripMenuItem
+    Friend WithEvents mniClose As ToolStripMenuItem
+    Friend WithEvents mniNew As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents cmLines As ContextMenuStrip
+    Friend WithEvents mniDeleteSelected As ToolStripMenuItem
+    Friend WithEvents mniClearAll As ToolStripMenuItem
+    Private WithEvents imgLocks As ImageList
+    Friend WithEvents Button1 As ControlsLib.DJButton
+    Friend WithEvents StatusStrip1 As StatusStrip
+    Friend WithEvents sbMain As ToolStripStatusLabel
+    Friend WithEvents pbMain As ToolStripProgressBar
+    Friend WithEvents dgExcelSource As ControlsLib.DJWindowsDataGridView
+End Class

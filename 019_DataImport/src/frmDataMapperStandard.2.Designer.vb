@@ -1,0 +1,49 @@
+Partial Class frmDataMapperStandard
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents txtExcelPath As ControlsLib.DJTextBox
+    Friend WithEvents btnBrowse As ControlsLib.DJButton
+    Friend WithEvents Label1 As ControlsLib.DJLabel
+    Friend WithEvents ofd As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents cmbImporttype As ControlsLib.BMComboBox
+    Friend WithEvents Label2 As ControlsLib.DJLabel
+    Friend WithEvents btnEvaluate As ControlsLib.DJButton
+    Friend WithEvents dgExcelSource As ControlsLib.DJWindowsDataGridView
+    Friend WithEvents Label3 As ControlsLib.DJLabel
+    Friend WithEvents Label4 As ControlsLib.DJLabel
+    Friend WithEvents dgDestination As ControlsLib.DJWindowsDataGridView
+    Friend WithEvents ColumnName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents pnlLines As System.Windows.Forms.Panel
+    Friend WithEvents btnTest As ControlsLib.DJButton
+    Friend WithEvents btnRunImport As ControlsLib.DJButton
+    Friend WithEvents DataGridViewTextBoxColumn1 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Required As System.Windows.Forms.DataGridViewImageColumn
+    Friend WithEvents colUnique As System.Windows.Forms.DataGridViewImageColumn
+    Friend WithEvents Transform As System.Windows.Forms.DataGridViewImageColumn
+    Friend WithEvents Filler As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents btnClose As ControlsLib.DJButton
+    Friend WithEvents chkIncludesHeader As ControlsLib.TGCheckBox
+    Friend WithEvents Label5 As ControlsLib.DJLabel
+    Friend WithEvents ndHeaderRow As ControlsLib.DJNumericUpDown
+    Friend WithEvents ndFirstDataRow As ControlsLib.DJNumericUpDown
+    Friend WithEvents Label6 As ControlsLib.DJLabel
+    Friend WithEvents chkImportAll As ControlsLib.TGCheckBox
+    Friend WithEvents chkImportSpecific As ControlsLib.TGCheckBox
+    Friend WithEvents ndStartingRow As ControlsLib.DJNumericUpDown
+    Friend WithEvents Label7 As ControlsLib.DJLabel
+    Friend WithEvents Label8 As ControlsLib.DJLabel
+    Friend WithEvents ndEndingRow As ControlsLib.DJNumericUpDown
+    Friend WithEvents rdoAllowUpdate As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoInsertOnly As System.Windows.Forms.RadioButton
+    Friend WithEvents txtProcessName As ControlsLib.DJTextBox
+    Friend WithEvents Label9 As ControlsLib.DJLabel
+    Friend WithEvents cmLines As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents mniDeleteSelected As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mniClearAll As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents rdoInsertAny As System.Windows.Forms.RadioButton
+    Friend WithEvents tmrSTatus As System.Windows.Forms.Timer
+    Friend WithEvents lblBudgetClient As ControlsLib.DJLabel
+    Friend WithEvents cmbClients As ControlsLib.BMComboBox
+    Friend WithEvents lblBudgYear As ControlsLib.DJLabel
+End Class

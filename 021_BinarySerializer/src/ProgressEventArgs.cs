@@ -1,0 +1,19 @@
+using System;
+
+namespace BinarySerializer
+{
+   public class ProgressEventArgs : EventArgs
+    {
+        public bool Error { get; }
+        public string Status { get; }
+        public int Progress { get; }
+        public ProgressEventArgs(bool error, string status, int progress)
+        {
+            Error = error;
+            Status = status;
+            Progress = progress;
+        }
+    }
+
+
+}

@@ -1,0 +1,59 @@
+Imports StaticObjects
+Imports StaticObjects.Classes
+Imports CaliberData
+Imports SharedObjects
+Imports ThemeTools
+Public Class frmEditDocument
+    ''' <summary>
+    ''' Set this before showing the form; only Load checks it for Nothing.
+    ''' </summary>
+    Public curDoc As CommonClasses.Document
+
+    Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
+        Dim strErr As String = ""
+        curDoc.DocTitle = txtDocTitle.Text
+        If curDoc.Save(New ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr), strErr) Then
+            Me.DialogResult = Windows.Forms.DialogResult.OK
+        End If
+    End Sub
+
+    Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
+        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+    End Sub
+
+    Private Sub btnUpload_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpload.Click
+        Dim strErr As String = ""
+        Dim curPath As String = UnifiedUserSettingsPath.gUnifiedUserSettingsPath
+        ' Proposes the local copy, e.g. ID 12 and extension pdf give "Documents\Doc_12.pdf" under
+        ' the settings path.
+        ofd.FileName = curPath & "Documents\Doc_" & curDoc.ID & "." & curDoc.Extension
+        Dim res As DialogResult = ofd.ShowDialog()
+        If res = Windows.Forms.DialogResult.Cancel Then Exit Sub
+        If System.IO.File.Exists(ofd.FileName) = False Then Exit Sub
+
+        curDoc.DocPath = ofd.FileName
+        ' Takes the text after the last dot, e.g. "scan.v2.pdf" gives "pdf". With no dot the whole
+        ' path becomes the extension.
+        curDoc.Extension = curDoc.DocPath.Substring(curDoc.DocPath.LastIndexOf(".") + 1)
+        ' Runs the save handler first so the new path and extension are stored. A successful save
+        ' sets DialogResult to OK, so a modal dialog closes after this handler whatever the upload
+        ' result.
+        btnSave.PerformClick()
+        If curDoc.UploadFile(New ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr), ofd.FileName, strErr, True) Then
+            MsgBox("Document was successfully uploaded.", MsgBoxStyle.Information, "Upload Complete")
+            Me.DialogResult = Windows.Forms.DialogResult.OK
+        Else
+            MsgBox("Document failed to upload properly.  The error message was:  " & strErr, MsgBoxStyle.Exclamation, "Upload Failed")
+        End If
+    End Sub
+
+    Private Sub frmEditDocument_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        If (curDoc IsNot Nothing) Then
+            txtDocTitle.Text = curDoc.DocTitle
+        End If
+    End Sub
+
+    Private Sub frmEditDocument_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
+        Functions.PaintGradient(Me.ClientRectangle, e)
+    End Sub
+End Class

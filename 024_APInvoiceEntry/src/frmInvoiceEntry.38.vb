@@ -1,0 +1,314 @@
+Imports DevExpress.LookAndFeel
+Imports DevExpress.Utils.CommonDialogs.Internal
+Imports DevExpress.XtraEditors.Controls
+Imports DevExpress.XtraGrid.Views.Grid
+Imports Caliber.AP.BLL
+Imports Serilog
+
+Partial Public Class frmInvoiceEntry
+    Inherits DevExpress.XtraEditors.XtraForm
+
+#Region " Windows Form Designer generated code "
+#End Region
+
+#Region " Methods "
+
+#Region "  Form Methods & Event Handlers"
+
+    Private Sub chkOnHold_EditValueChanging(sender As Object, e As DevExpress.XtraEditors.Controls.ChangingEventArgs) _
+        Handles chkOnHold.EditValueChanging
+
+        If e.NewValue <> True Then Exit Sub
+
+        Dim selectedItem As Common_Objects.ListItem = TryCast(GetComboSelectedItemTHREADSAFE(cboPaymentMethods), Common_Objects.ListItem)
+        If selectedItem IsNot Nothing Then
+            Dim paymentType As AlmeVo.Enums.PaymentTypes = CType(selectedItem.Value, AlmeVo.Enums.PaymentTypes)
+            If paymentType = AlmeVo.Enums.PaymentTypes.Manual Or paymentType = AlmeVo.Enums.PaymentTypes.OnLine Then
+                Common_Objects.Globals.MessageBox_THREADSAFE(Me, "Manual or On-Line payments can not be placed into On Hold status.", AlmeVo.Globals.gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                e.Cancel = True
+                FsThemeFix()
+            End If
+        End If
+
+    End Sub
+
+    Private Sub cboPaymentMethods_ClientSizeChanged(sender As Object, e As EventArgs) _
+        Handles cboPaymentMethods.ClientSizeChanged
+
+        FsThemeFix()
+
+    End Sub
+
+    ''' <summary>
+    ''' This handles the newly created vendor name.
+    ''' -----
+    ''' Note: This event is handled when there is no existing vendor code and the user is entering a new vendor name.
+    ''' </summary>
+    Private Sub cboVendors_ProcessNewValue(sender As Object, e As DevExpress.XtraEditors.Controls.ProcessNewValueEventArgs) _
+        Handles cboVendors.ProcessNewValue
+
+        _newVendorName = cboVendors.Text
+        FsThemeFix()
+
+    End Sub
+
+    Private Sub cboVendors_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) _
+        Handles cboVendors.PreviewKeyDown, cboVendorCode.PreviewKeyDown
+
+        _keyTabPressedVendor = (e.KeyCode = Keys.Tab)
+        FsThemeFix()
+
+    End Sub
+
+#End Region ' Form Methods
+
+#End Region ' Methods
+
+#Region " FIELDS "
+
+#End Region ' FIELDS
+
+#Region " Local Utility Functions "
+
+    Private Sub FsThemeFix()
+
+        If (Not gvILIS Is Nothing) Then
+            If (LookAndFeel?.ActiveSkinName = "melribexskin") Then
+                gvILIS.ColumnPanelRowHeight = _fsThemeGvHeight
+            End If
+        End If
+
+    End Sub
+
+#End Region ' Local Utility Functions
+
+#Region " Delegates "
+
+    Public Enum EditStatuses
+        UnlockEverything = 0
+        GLItemsExist
+        [ReadOnly]
+    End Enum
+
+#Region " Form Delegates "
+
+    Public Delegate Sub NextInvoiceEventHandler()
+
+#Region " ComboBox Delegate defis "
+
+    Private Delegate Sub DEL_SetupLookupComboBox(cbo As InvoiceEntryGridLookup, records As List(Of Object),
+                                                    columnVisible As String, columnValue As String)
+
+    Public Delegate Function DEL_GetGridLookupComboBoxItems(ByVal ccmb As InvoiceEntryGridLookup) As List(Of Object)
+
+    Public Delegate Sub DEL_ClearComboBox(ByVal ccmb As ControlsLib.BMComboBox)
+
+    Public Delegate Sub DEL_SetComboBoxSelectedIndex(ByVal cmb As ControlsLib.BMComboBox, ByVal index As Integer)
+
+    Public Delegate Sub DEL_SetComboBoxSelectedItem(ByVal cmb As Object, ByVal item As Object)
+
+    Public Delegate Sub DEL_SetComboBoxText(ByVal cmb As ControlsLib.BMComboBox, ByVal txt As String)
+
+    Public Delegate Sub DEL_AddItemAndSelectToComboBox(ByVal cmb As ControlsLib.BMComboBox, ByVal str As String)
+
+    Public Delegate Sub DEL_AddObjectToComboBox(ByVal cmb As Object, ByVal item As Object)
+
+    Public Delegate Function DEL_GetComboBox(ByVal ccmb As Object) As Object
+
+    Public Delegate Function DEL_GetComboBoxSelectedItem(ByVal ccmb As Object) As Object
+
+    Public Delegate Function DEL_GetInvoiceEntryComboBoxSelectedItem(ByVal ccmb As Object) As Object
+
+    Public Delegate Sub DEL_SetInvoiceEntryComboBoxSelectedIndex(ByVal ccmb As Object, ByVal Index As Integer)
+
+    Public Delegate Sub DEL_SetInvoiceEntryComboBoxSelectedItem(ByVal ccmb As Object, ByVal item As Object)
+
+    Public Delegate Function DEL_GetControlSelectedItem(ByVal ctl As InvoiceEntryComboBox) As Object
+
+    Public Delegate Function DEL_GetComboBoxItems(ByVal ccmb As InvoiceEntryComboBox) _
+        As ControlsLib.ObservableRangeCollection(Of Object)
+
+    Public Delegate Function DEL_GetBMComboBoxItems(ByVal ccmb As ControlsLib.BMComboBox) _
+        As ControlsLib.ObservableRangeCollection(Of Object)
+
+    Public Delegate Function DEL_GetComboItemCount(ByVal cmb As ControlsLib.BMComboBox) As Integer
+
+    Public Delegate Function DEL_GetInvoiceEntryComboBoxItem(ByVal ccmb As Object, ByVal index As Integer) As Object
+
+    Public Delegate Function DEL_GetInvoiceEntryComboBoxItemCount(ByVal ccmb As Object) As Integer
+
+    Public Delegate Function DEL_GetComboBoxSelectedIndex(ByVal ccmb As ControlsLib.BMComboBox) As Integer
+
+#End Region ' ComboBox Delegate defis
+
+#Region " DatepickerInvoice Delegate Defs "
+
+    Public Delegate Function DEL_GetDTPValue(ByVal dtp As ControlsLib.BMDatePickerInvoice) As Date
+
+    Public Delegate Sub DEL_SetDTPValue(ByVal dtp As ControlsLib.BMDatePickerInvoice, ByVal value As Date)
+
+    Public Delegate Function DEL_ValidateDTPInput(ByVal dtp As ControlsLib.BMDatePickerInvoice) As Boolean
+
+#End Region ' DatepickerInvoice Delegate Defs
+
+#Region " DataGrid Delegate Defs "
+
+    Private Delegate Sub DEL_SetDGDataSource(ByVal dg As DevExpress.XtraGrid.GridControl, ByVal dt As DataTable)
+
+    Public Delegate Sub DEL_ClearDGRowsThreadSafe(ByVal dg As ControlsLib.BMDataGridView)
+
+    Public Delegate Function DEL_GetDGRowCount(ByVal dg As ControlsLib.BMDataGridView) As Integer
+    Public Delegate Sub DEL_SetDGCellSelected(ByVal dg As DevExpress.XtraGrid.GridControl,
+                                              ByVal rowIndex As Integer, ByVal colName As String)
+    Public Delegate Sub DEL_SetDGCellRowCellValue(ByVal dg As DevExpress.XtraGrid.GridControl,
+                                                  ByVal rowIndex As Integer, ByVal colName As String, ByVal value As Object)
+    Public Delegate Sub DEL_SetDataGridCellValue(ByVal dg As DevExpress.XtraGrid.GridControl,
+                                                           ByVal rowIndex As Integer, ByVal colIndex As Integer, ByVal value As String)
+    Public Delegate Sub DEL_AddDGRowsThreadSafe(ByVal dg As DevExpress.XtraGrid.GridControl, ByVal dgr As DataGridViewRow)
+    Public Delegate Sub DEL_ClearDGCellItems(ByVal dg As DevExpress.XtraGrid.GridControl, ByVal dgc As DataGridViewComboBoxCell)
+    Public Delegate Sub DEL_AddDGCellComboItem(ByVal dg As DevExpress.XtraGrid.GridControl,
+                                               ByVal dgc As DataGridViewComboBoxCell, ByVal item As String)
+
+    Public Delegate Function DEL_GetDGColumnIndex(ByVal dg As DevExpress.XtraGrid.GridControl, ByVal colName As String) _
+        As Integer
+
+    Public Delegate Function DEL_GetDGColumn(ByVal dg As DevExpress.XtraGrid.GridControl, ByVal colname As String) _
+        As DevExpress.XtraGrid.Columns.GridColumn
+
+    Public Delegate Sub DEL_SetDGColumnReadOnly(ByVal dg As DevExpress.XtraGrid.GridControl, ByVal colname As String,
+                                                ByVal bReadOnly As Boolean)
+
+    Public Delegate Sub DEL_SetDGColumnvisible(ByVal dg As DevExpress.XtraGrid.GridControl, ByVal colname As String,
+                                                ByVal bvisible As Boolean)
+
+    Public Delegate Sub DEL_SetDataGridColumnWidth(ByVal dg As DevExpress.XtraGrid.GridControl,
+                                                  ByVal dgc As DevExpress.XtraGrid.Columns.GridColumn, ByVal wid As Integer)
+
+    Public Delegate Sub DEL_SetDGReadOnly(ByVal dg As DevExpress.XtraGrid.GridControl, ByVal bReadOnly As Boolean)
+
+    Public Delegate Function DEL_GetDGRow(ByVal dg As DevExpress.XtraGrid.GridControl, ByVal index As Integer) As Object
+    Public Delegate Function DEL_GetDGRows(ByVal dg As System.Windows.Forms.DataGridView) As DataGridViewRowCollection
+    Public Delegate Function DEL_GetDXDGV(ByVal dg As DevExpress.XtraGrid.GridControl) As DevExpress.XtraGrid.Views.Grid.GridView
+    Public Delegate Function DEL_GetDG(ByVal dg As System.Windows.Forms.DataGridView) As DataGridView
+
+    Public Delegate Function DEL_GetDGColumnName(ByVal dg As DevExpress.XtraGrid.GridControl,
+                                                  ByVal dgc As DevExpress.XtraGrid.Columns.GridColumn) As String
+
+    Public Delegate Function DEL_GetDGColumnNameByIndex(ByVal dg As DevExpress.XtraGrid.GridControl, ByVal index As Integer) _
+        As String
+#End Region ' DataGrid Delegate Defs
+
+#Region " Checkbox Delegate Defs "
+
+    Public Delegate Function DEL_GetCheckBoxValue(ByVal chk As ControlsLib.TGCheckBox) As Boolean
+
+    Public Delegate Sub DEL_SetCheckBoxValue(ByVal chk As ControlsLib.TGCheckBox, ByVal checked As Boolean)
+
+    Public Delegate Function DEL_GetCheckBoxAutoCheck(ByVal chk As ControlsLib.TGCheckBox) As Boolean
+
+#End Region ' Checkbox Delegate Defs
+
+#Region " Textbox Delegate Defs "
+    Public Delegate Function DEL_GetTextBoxText(ByVal txtbox As ControlsLib.DJTextBox) As String
+    Public Delegate Sub DEL_SetTextBoxText(ByVal txtbox As ControlsLib.DJTextBox, ByVal txt As String)
+    Public Delegate Function DEL_GetMLTextBoxText(ByVal txtbox As ControlsLib.BMMultiLineTextBox) As String
+    Public Delegate Sub DEL_SetMLTextBoxText(ByVal txtbox As ControlsLib.BMMultiLineTextBox, ByVal txt As String)
+    Public Delegate Sub DEL_SetMLTextBoxReadOnly(ByVal txt As ControlsLib.BMMultiLineTextBox, ByVal bReadOnly As Boolean)
+    Public Delegate Sub DEL_SetTextBoxReadOnly(ByVal txt As ControlsLib.DJTextBox, ByVal bReadOnly As Boolean)
+#End Region ' Textbox Delegate Defs
+
+    Public Delegate Sub DEL_UpdatePanel(ByVal pnl As Panel)
+    Public Delegate Sub DEL_ClearGridBox(ByVal ccmb As InvoiceEntryGridLookup)
+
+    Public Delegate Function DEL_GetRadioButtonValue(ByVal rdo As RadioButton) As Boolean
+
+    Public Delegate Function DEL_GetControlSize(ByVal ctl As Control) As Size
+
+    Public Delegate Function DEL_GetControllocation(ByVal ctl As Control) As Point
+
+    Public Delegate Function DEL_GetControlEnable(ByVal ctl As Control) As Boolean
+
+    Public Delegate Function DEL_GetLabelText(ByVal lbl As DevExpress.XtraEditors.LabelControl) As String
+
+    Public Delegate Sub DEL_SetToolstripItemEnable(ByVal ts As DevExpress.XtraBars.Bar, ByVal tsi As DevExpress.XtraBars.BarButtonItem,
+                                                   ByVal bEnabled As Boolean)
+    Public Delegate Sub DEL_SetControlEnable(ByVal ctl As Control, ByVal bEnabled As Boolean)
+
+    Public Delegate Sub DEL_SetControlVisible(ByVal ctl As Control, ByVal bVisible As Boolean)
+    Public Delegate Sub DEL_SetToolTipText(ByVal tt As ToolTip, ByVal ctl As Control, ByVal ttText As String)
+
+    Public Delegate Sub DEL_FocusControl(ByVal ctl As Control)
+
+#End Region ' Form Delegates
+
+#End Region ' Delegates
+
+End Class
+
+#Region " LOOKUP TABLES "
+<Serializable()> Public MustInherit Class FormSettings
+#Region " Data Members "
+
+        <NonSerialized()> Private _logger As ILogger
+
+#End Region ' Data Members
+
+    Protected Sub New()
+        _logger = LoggingService.LogService.GetLogger(Me.GetType(), Nothing)
+    End Sub
+
+    Public Sub LoadFormSettings(ByRef fSettings As Object) 'easier to use reflection than overloading and passing by ref solution
+
+        Try
+            Dim sFormName As String = fSettings.GetType.FullName
+
+            Dim sSettingsPath As String = ""
+            If sFormName.Trim.ToLower.Contains("caliber.") Then
+                sFormName = sFormName.Substring(0, sFormName.LastIndexOf("+")).Replace("Caliber.", "") 'the plus version comes from the Nested classes in the Correspondence form code. And the Replace code was for InvoiceEntryForms
+            End If
+            sSettingsPath = Globals.gUserSettingsPath & sFormName & "_settings.bin"
+            If System.IO.File.Exists(sSettingsPath) = True Then
+                Dim stream As New System.IO.FileStream(sSettingsPath, IO.FileMode.Open)
+                Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+                fSettings = formatter.Deserialize(stream)
+                stream.Flush()
+                stream.Close()
+                stream.Dispose()
+                stream = Nothing
+            End If
+        Catch ex As Exception
+
+            If ex.Message <> "End of Stream encountered before parsing was completed." Then
+                'this gets thrown from serialization, which is not allowing me to fix it. So I don't want to send notifications unless some other error is thrown.
+                _logger.ForContext("MethodName", System.Reflection.MethodBase.GetCurrentMethod().Name, False).Error(ex, ex.Message)
+            End If
+        End Try
+
+    End Sub
+
+    Public Sub SaveFormSettings(ByRef fSettings As Object) 'easier to use reflection than overloading and passing by ref solution
+        Try
+            Dim sFormName As String = fSettings.GetType.FullName
+            Dim sSettingsPath As String = ""
+            If sFormName.Trim.ToLower.Contains("caliber.") Then
+                sFormName = sFormName.Substring(0, sFormName.LastIndexOf("+")).Replace("Caliber.", "") 'the plus version comes from the Nested classes in the Correspondence form code. And the Replace code was for InvoiceEntryForms
+            End If
+            sSettingsPath = Globals.gUserSettingsPath & sFormName & "_settings.bin"
+            Dim stream As New System.IO.FileStream(sSettingsPath, IO.FileMode.Create)
+            Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+            formatter.Serialize(stream, fSettings)
+            stream.Flush()
+            stream.Close()
+            stream.Dispose()
+            stream = Nothing
+        Catch ex As Exception
+            If ex.Message.IndexOf("since the data was loaded", System.StringComparison.OrdinalIgnoreCase) < 0 AndAlso ex.Message.IndexOf("being used by another process", System.StringComparison.OrdinalIgnoreCase) < 0 Then
+                _logger.ForContext("MethodName", System.Reflection.MethodBase.GetCurrentMethod().Name, False).Error(ex, ex.Message)
+            End If
+        End Try
+
+    End Sub
+
+End Class
+
+#End Region ' LOOKUP TABLES

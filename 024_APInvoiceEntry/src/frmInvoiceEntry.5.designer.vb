@@ -1,0 +1,57 @@
+Partial Class frmInvoiceEntry
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents BarButtonItem12 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents BarButtonItem13 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents Bar2 As DevExpress.XtraBars.Bar
+    Friend WithEvents bbiAddNewInvoice As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiTiffViewer As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiVoidInvoice As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiMAkePayment As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiPaymentHistory As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiInvoiceLog As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiConfigure As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiEmailVendor As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents BarButtonItem9 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents BarButtonItem10 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents BarButtonItem14 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents BarButtonItem15 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents BarButtonItem16 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents BarButtonItem17 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents BarButtonItem18 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents BarButtonItem19 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents Bar1 As DevExpress.XtraBars.Bar
+    Friend WithEvents bbiNewNote As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiEditNote As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiDelete As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiViewNote As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiPrintNotes As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents StandaloneBarDockControl1 As DevExpress.XtraBars.StandaloneBarDockControl
+    Friend WithEvents pnlNotes As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents LabelControl1 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents Bar3 As DevExpress.XtraBars.Bar
+    Friend WithEvents colDocName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colDocType As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colDocSize As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colDocDate As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colDocUploadBy As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents pnlDocs As DevExpress.XtraEditors.PanelControl
+    Public WithEvents cmnuDocuments As System.Windows.Forms.ContextMenuStrip
+    Public WithEvents ViewToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents NewToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents EditToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents DeleteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents PasteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents uDocs As CaliberDocuments.ucDocuments
+    Friend WithEvents ImageCollection1 As DevExpress.Utils.ImageCollection
+    Friend WithEvents PictureEdit1 As DevExpress.XtraEditors.PictureEdit
+    Friend WithEvents lblComments As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lblRejectedBy As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents sepReclass As ToolStripSeparator
+    Friend WithEvents ReclassExpenseToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents PictureEdit2 As DevExpress.XtraEditors.PictureEdit
+    Friend WithEvents lblVendorNotes As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents txtVendorNotes As ControlsLib.BMMultiLineTextBox
+    Friend WithEvents lnkPaymentDetails As LinkLabel
+End Class

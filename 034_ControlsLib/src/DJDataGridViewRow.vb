@@ -1,0 +1,52 @@
+Public Class DJDataGridViewRow
+    Inherits DataGridViewRow
+
+    Private mTag2 As Object
+    Private mCellContent As Object
+
+    Sub New()
+        mTag2 = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' CellContent is stored before the casts, so it is kept even if they or CreateRow throw. Every
+    ''' exception is swallowed. obj must be a DJDataGridView and obj2 an Object array.
+    ''' </summary>
+    Public Sub CreateCells(ByVal obj As Object, ByVal obj2 As Object)
+        Try
+            mCellContent = obj2
+            CType(obj, DJDataGridView).CreateRow(CType(obj2, Object()), Me)
+        Catch ex As System.Exception
+        End Try
+    End Sub
+
+    Public Property TagDR() As Object
+        Get
+            Return mTag2
+        End Get
+        Set(ByVal value As Object)
+            mTag2 = value
+        End Set
+    End Property
+
+    Public ReadOnly Property CellContent() As Object
+        Get
+            Return mCellContent
+        End Get
+    End Property
+
+    Private Delegate Function DEL_GETDG(ByVal obj As DJDataGridView) As DJDataGridView
+    ''' <summary>
+    ''' Called off the UI thread, it re-enters itself through Invoke on the grid's thread. It
+    ''' returns the same grid either way.
+    ''' </summary>
+    Private Function GetDG_THREADSAFE(ByVal obj As DJDataGridView) As DJDataGridView
+        If obj.InvokeRequired Then
+            Dim C As New DEL_GETDG(AddressOf GetDG_THREADSAFE)
+            Return CType(obj.Invoke(C, New Object() {obj}), DJDataGridView)
+        Else
+            Return obj
+        End If
+    End Function
+
+End Class

@@ -1,0 +1,115 @@
+''' <summary>
+''' Standard DataGridView that recolors itself from the current DevExpress skin on every paint, so a
+''' theme change shows on the next repaint.
+''' </summary>
+Public Class DJWindowsDataGridView
+    Inherits Windows.Forms.DataGridView
+    Private Sub DJWindowsDataGridView_Paint(sender As Object, e As PaintEventArgs) Handles MyClass.Paint
+        Dim oSkin As DevExpress.Skins.Skin, oElement As DevExpress.Skins.SkinElement
+
+
+        ' Header visual styles must be off, or Windows paints the headers and the header style
+        ' colors below are ignored.
+        EnableHeadersVisualStyles = False
+        ' The template height only affects rows created after this point.
+        RowTemplate.Height = 22
+        MyBase.ColumnHeadersHeight = 22
+        ColumnHeadersBorderStyle = DataGridViewHeaderBorderStyle.Single
+        oSkin = DevExpress.Skins.GridSkins.GetSkin(DevExpress.LookAndFeel.UserLookAndFeel.Default)
+
+        oElement = oSkin(DevExpress.Skins.GridSkins.SkinHeader)
+        ColumnHeadersDefaultCellStyle.ForeColor = oElement.Color.GetForeColor()
+        ' An all-zero ARGB value means the skin gives no header color; fall back to
+        ' SkinHeaderSpecial, then to the even-row background.
+        If oElement.Color.BackColor.ToArgb = System.Drawing.Color.FromArgb(0, 0, 0, 0).ToArgb Then
+            oElement = oSkin(DevExpress.Skins.GridSkins.SkinHeaderSpecial)
+            If oElement.Color.BackColor.ToArgb = System.Drawing.Color.FromArgb(0, 0, 0, 0).ToArgb Then
+                ' Unified grid should paint header using SkinGridEvenRow.Color.BackColor component
+                oElement = oSkin(DevExpress.Skins.GridSkins.SkinGridEvenRow)
+                ColumnHeadersDefaultCellStyle.BackColor = oElement.Color.GetBackColor
+            Else
+                ColumnHeadersDefaultCellStyle.BackColor = oElement.Color.GetBackColor
+            End If
+        Else
+            ColumnHeadersDefaultCellStyle.BackColor = oElement.Color.GetBackColor
+        End If
+
+        Dim sEvenRowElement As String = DevExpress.Skins.GridSkins.SkinGridRow
+        Dim evenRowElement As DevExpress.Skins.SkinElement = oSkin(sEvenRowElement)
+
+        Dim sOddRowElement As String = DevExpress.Skins.GridSkins.SkinGridOddRow
+        Dim oddRowElement As DevExpress.Skins.SkinElement = oSkin(sOddRowElement)
+
+        Dim sEmptyAreaElement As String = DevExpress.Skins.GridSkins.SkinGridEmptyArea
+        Dim emptyAreaElement As DevExpress.Skins.SkinElement = oSkin(sEmptyAreaElement)
+
+        BackgroundColor = emptyAreaElement.Color.GetBackColor
+
+        ' Only horizontal lines are drawn between rows.
+        CellBorderStyle = DataGridViewCellBorderStyle.SingleHorizontal
+        ' Selection colors come from the skin's version of the system highlight colors.
+        DefaultCellStyle.SelectionBackColor = DevExpress.LookAndFeel.LookAndFeelHelper.GetSystemColor(DevExpress.LookAndFeel.UserLookAndFeel.Default.ActiveLookAndFeel, SystemColors.Highlight)
+        DefaultCellStyle.SelectionForeColor = DevExpress.LookAndFeel.LookAndFeelHelper.GetSystemColor(DevExpress.LookAndFeel.UserLookAndFeel.Default.ActiveLookAndFeel, SystemColors.HighlightText)
+
+        Dim r As Integer = 0
+        For Each row As DataGridViewRow In Rows
+            ' Rows whose ErrorText starts with "custom" in any case get a chosen back color.
+            If Rows(r).ErrorText.ToLower().StartsWith("custom") Then
+                Dim color As System.Drawing.Color
+                ' r counts from 0, so the first, third, fifth rows take the even-row colors.
+                If r Mod 2 = 0 Then
+                    ' Even line- use background color and paint text in 'foreground color'
+                    color = evenRowElement.Color.GetBackColor()
+                    Rows(r).DefaultCellStyle.ForeColor = evenRowElement.Color.GetForeColor()
+                Else
+                    color = oddRowElement.Color.BackColor
+                    ' A zero ARGB odd-row fore color means the skin gives none; the even-row fore
+                    ' color is used.
+                    If oddRowElement.Color.ForeColor.ToArgb = System.Drawing.Color.FromArgb(0, 0, 0, 0).ToArgb Then
+                        Rows(r).DefaultCellStyle.ForeColor = evenRowElement.Color.GetForeColor()
+                    Else
+                        Rows(r).DefaultCellStyle.ForeColor = oddRowElement.Color.ForeColor
+                    End If
+                End If
+                ' Expected form is "custom|<ARGB integer>"; "custom|-65536" gives opaque red. Any
+                ' other part count or an unparsable number keeps the alternating skin color.
+                Dim colors As String() = Rows(r).ErrorText.Split("|")
+                If colors.Length = 2 Then
+                    Try
+                        color = Drawing.Color.FromArgb(Integer.Parse(colors(1)))
+                    Catch ex As Exception
+                    End Try
+                End If
+                If r Mod 2 = 0 Then
+                    Rows(r).DefaultCellStyle.BackColor = color
+                    Rows(r).DefaultCellStyle.ForeColor = evenRowElement.Color.GetForeColor
+                Else
+                    Rows(r).DefaultCellStyle.BackColor = color
+                    If oddRowElement.Color.ForeColor.ToArgb = System.Drawing.Color.FromArgb(0, 0, 0, 0).ToArgb Then
+                        Rows(r).DefaultCellStyle.ForeColor = evenRowElement.Color.GetForeColor
+                    Else
+                        Rows(r).DefaultCellStyle.ForeColor = oddRowElement.Color.ForeColor
+                    End If
+                End If
+            Else
+                If r Mod 2 = 0 Then
+                    Rows(r).DefaultCellStyle.BackColor = evenRowElement.Color.GetBackColor()
+                    Rows(r).DefaultCellStyle.ForeColor = evenRowElement.Color.GetForeColor()
+                Else
+                    Rows(r).DefaultCellStyle.BackColor = oddRowElement.Color.BackColor
+                    If oddRowElement.Color.ForeColor.ToArgb = System.Drawing.Color.FromArgb(0, 0, 0, 0).ToArgb Then
+                        Rows(r).DefaultCellStyle.ForeColor = evenRowElement.Color.GetForeColor
+                    Else
+                        Rows(r).DefaultCellStyle.ForeColor = oddRowElement.Color.ForeColor
+                    End If
+                End If
+            End If
+            r += 1
+        Next
+
+        Dim sGridLineElement As String = DevExpress.Skins.GridSkins.SkinGridLine
+        Dim oGridLineElement As DevExpress.Skins.SkinElement = oSkin(sGridLineElement)
+        ' Grid lines take the background of the skin's grid-line element.
+        Me.GridColor = oGridLineElement.Color.GetBackColor
+    End Sub
+End Class

@@ -1,0 +1,2364 @@
+Imports System.ComponentModel
+
+''' <summary>
+''' The Caliber Web Service relies heavily on enumeration constants, which are kept in this class library.
+''' </summary>
+Public Class Enums
+
+    ''' <summary>
+    ''' This is the key shared by every Custom attribute on PaymentTypes, so changing it changes the
+    ''' key for all of them at once. It has to stay a Const, because attribute arguments must be
+    ''' compile-time constants.
+    ''' </summary>
+    Private Const PAYMENT_TYPE_AP_VALUE As String = "ApValue"
+
+    ''' <summary>
+    ''' Turns a PaymentTypes member name into display text. A name is matched only when it is
+    ''' spelled exactly as one of the cases, so text that is already formatted, such as "Credit
+    ''' Card", comes back unchanged. Member names without a case, such as Check, ACH or Veltalix, are
+    ''' also returned as given. This text is kept apart from the Description attributes on
+    ''' PaymentTypes, and the two do not always read the same: CashiersCheck gives "Cashier's Check"
+    ''' here but "Cashiers Check" there.
+    ''' </summary>
+    Public Shared Function GetNameFromEnum(ByVal pt As String) As String
+        Dim b As String
+        Select Case pt
+            Case "CashiersCheck"
+                b = "Cashier's Check"
+            Case "CreditCard"
+                b = "Credit Card"
+            Case "MoneyOrder"
+                b = "Money Order"
+            Case "TravelersCheck"
+                b = "Travelers Check"
+            Case "WireTransfer"
+                b = "Wire Transfer"
+            Case "SystemCredit"
+                b = "System Credit"
+            ' Nothing matches none of the cases and reaches this branch, so a Nothing argument is
+            ' returned as Nothing.
+            Case Else
+                b = pt
+        End Select
+        Return b
+    End Function
+
+    Public Enum ACHAccountTypes
+        Checking = 0
+        Savings = 1
+        Other = 2
+    End Enum
+
+    Public Enum ACHFilterOptions
+        All = 0
+        ACHOnly = 1
+        NonACHOnly = 2
+    End Enum
+
+    Public Enum ACHRecordGroup
+        PPD = 0
+        WEB = 1
+    End Enum
+
+    Public Enum APAgingDateType
+        DueDate = 0
+        InvoiceDate = 1
+        PostToGLDate = 2
+        ReadyToPayDate = 3
+    End Enum
+
+    Public Enum APAutomationDate
+        CurrentDate = 0
+        InvoiceDate = 1
+    End Enum
+
+    Public Enum APPartnerProviders
+        CYRATIA = 0
+        Veltalix = 1
+        Avid = 2
+    End Enum
+
+    Public Enum ARC_BoardApprovalOptions
+        AnyBoardMember = 0
+        ArchitecturalGroupMember = 1
+        Individual = 2
+    End Enum
+
+    Public Enum ARC_ExpiryActions
+        None = 0
+        ApproveThisStage = 1
+        RejectThisStage = 2
+        HoldAtThisStage = 3
+    End Enum
+
+    Public Enum ARC_RequirementTypes
+        None = 0
+        OverallApproval = 1
+        StageApproval = 2
+        StageConsideration = 3
+        StageRejection = 4
+        OverallRejection = 5
+        FinalAcceptance = 6
+    End Enum
+
+    Public Enum ARC_ResponsibleParties
+        Owner = 0
+        MgmtCoManager = 1
+        Board = 2
+        ARCCommittee = 3
+        Legal = 4
+        LocalGovernment = 5
+        Vendor = 6
+        Other = 7
+    End Enum
+
+    Public Enum ARC_StageTypes
+        RootStage = 0
+        InProcess = 1
+        Acceptance = 2
+        Rejection = 3
+        FollowUp = 4
+    End Enum
+
+    Public Enum ARC_StepTypes
+        Send_Letter = 0
+        Send_Document = 1
+        Charge_Fee = 2
+        Upload_Document = 3
+        Board_Approval = 4
+        PlaceHolderStep = 5
+    End Enum
+
+    Public Enum AccountRequestStatuses
+        Open = 0
+        UnderReview = 1
+        Completed = 2
+        Rejected = 3
+    End Enum
+
+    Public Enum AccountingRequestTypes
+        Reversal = 0
+        Correction = 1
+        Refund = 2
+        Review = 3
+        NewEntry = 4
+    End Enum
+
+    Public Enum AddressTypes
+        Bank = 0
+        BankRemit = 1
+        ManagementCompany = 2
+        ClientOfficial = 3
+        ClientBilling = 4
+        ClientRemit = 5
+        Unit = 6
+        Contact = 7
+        Vendor = 8
+    End Enum
+
+    Public Enum AdvancedIntegrationBankingTypes
+        None = 0
+        LanbeDex = 1
+    End Enum
+
+    Public Enum AdvancedIntegrationBanks
+        None = 0
+        QUAVENO = 1
+        Alliance = 2
+        CAB_MOH_MutualPay = 3
+        UnionBank = 4
+        AdvancedBankingIntegrationPartner = 5
+        TruistBank = 6
+        WebsterBank = 7
+        BankUnited = 8
+        Heritage = 9
+    End Enum
+
+    Public Enum AdvancedIntegrationCredentialTypes
+        None = 0
+        AIMOOClientID = 1
+        AIMOOClientSecret = 2
+        AIMOOPaymentType = 3
+        Url = 4
+    End Enum
+
+    Public Enum AlertEventTypes
+        GlobalMessage = 0
+        GLEntryPosted = 1
+        BankAccountReconciliation = 2
+        BankAccountReconciliationReversed = 3
+        LockBoxFileProcessed = 4
+        ACHFileGenerated = 5
+        ACHFilePosted = 6
+        ACHFileRolledBack = 7
+        Note = 8
+        InvoiceCreated = 9
+        InvoiceAPApproved = 10
+        InvoiceMGRApproved = 11
+        InvoiceBoardApproved = 12
+        InvoiceReadyToPay = 13
+        InvoiceRejected = 14
+        InvoiceVoided = 15
+        InvoiceAPPosted = 16
+        InvoiceStatusChanged = 17
+        NewEntryRequest = 18
+        CorrectionRequest = 19
+        RefundRequest = 20
+        ReversalRequest = 21
+        ReviewRequest = 22
+        NewEntryRequestUpdated = 23
+        CorrectionRequestUpdated = 24
+        RefundRequestUpdated = 25
+        ReversalRequestUpdated = 26
+        ReviewRequestUpdated = 27
+        AccountingRequestResponse = 28
+        NewOwnerRequest = 29
+        MessageToUser = 30
+        Reminder = 31
+        NSFReported_AR = 32
+        ClientContactExpiration = 33
+        AutoBankInt_Lockbox_Success = 34
+        AutoBankInt_Lockbox_Failure = 35
+        AutoBankInt_Lockbox_Mismatch = 36
+        AutoBankInt_Lockbox_NoRecords = 37
+        AutoBankInt_Statements_Available = 38
+        AutoBankInt_Transactions_Success = 39
+        AutoBankInt_Transactions_Failure = 40
+        AutoBankInt_Transactions_NoRecords = 41
+        ARTRequestNotification = 42
+        AutoBankInt_Lockbox_ZeroAmount = 43
+        AutoBankInt_Lockbox_MissingLockboxCode = 44
+        PaymentGateway_TransactionPosted = 45
+        PaymentGateway_TransactionSettled = 46
+        PaymentGateway_TransactionRejected = 47
+        PaymentGateway_AddPropertySuccessful = 48
+        PaymentGateway_AddPropertyFailed = 49
+        PaymentGateway_RemoveProperty = 50
+        EscrowDocsRequested = 51
+        ArchitecturalItemAlert = 52
+        ManagementCompanyArchitectural = 53
+        ChargebackPosted = 54
+        ChargebackError = 55
+        VeltalixBatchSubmissionSuccess = 57
+        VeltalixBatchSubmissionFailure = 58
+        AvidBatchSubmissionSuccess = 59
+        AvidBatchSubmissionFailure = 60
+        InvoicePostedClosedPeriod = 61
+        HydraInApp = 62
+        ViolationCreated = 63
+        ViolationStatusChanged = 64
+        ViolationNoteAdded = 65
+        ViolationDeadlineApproaching = 66
+        ViolationDeadlineReached = 67
+        WorkOrderCreated = 68
+        WorkOrderNoteAdded = 69
+        WorkOrderAttachmentAdded = 70
+        WorkOrderClosed = 71
+        WorkOrderDeleted = 72
+        WorkOrderDeadlineApproaching = 73
+        WorkOrderDeadlineReached = 74
+        WorkOrderVendorAssigned = 75
+        WorkOrderLetterSent = 76
+        WorkOrderLetterEmailFailed = 77
+        ArchitecturalCreated = 78
+        ArchitecturalStatusChanged = 79
+        ArchitecturalNoteAdded = 80
+        ArchitecturalAttachmentAdded = 81
+        ArchitecturalDeadlineApproaching = 82
+        ArchitecturalDeadlineReached = 83
+        DelinquencyCreated = 84
+        DelinquencyStatusChanged = 85
+        DelinquencyNoteAdded = 86
+        DelinquencyDeadlineApproaching = 87
+        DelinquencyDeadlineReached = 88
+        ''' <summary>
+        ''' Values are explicit and not contiguous: 56 and 89 to 100 are unused. A new member needs
+        ''' a number no other member has, because a duplicate compiles silently.
+        ''' </summary>
+        ArchitecturalRevisionRequested = 101
+        ViolationAttachmentAdded = 102
+    End Enum
+
+    Public Enum AlertGatewayTypes
+        None = 0
+        Email = 1
+        Phone = 2
+        ''' <summary>
+        ''' Both is 3, the sum of Email (1) and Phone (2).
+        ''' </summary>
+        Both = 3
+    End Enum
+
+    Public Enum AlertHistoryFilters
+        ''' <summary>
+        ''' The Description text is separate from the member name, so renaming a member does not
+        ''' change what is shown for it.
+        ''' </summary>
+        <Description("Past 3 months")> ThreeMonths = 0
+        <Description("Past 6 months")> SixMonths = 1
+        <Description("Past 9 months")> NineMonths = 2
+        <Description("Past 12 months")> TwelveMonths = 3
+        <Description("All alerts")> AllAlerts = 4
+    End Enum
+
+    Public Enum AlertMessageErrorTypes
+        Generic = 0
+        ToAddress = 1
+        FromAddress = 2
+        ReplyToAddress = 3
+        OutgoingServer = 4
+        CreateEmailMessage = 5
+        UpdateEmailMessage = 6
+        EmailSettings = 7
+    End Enum
+
+    Public Enum AlertMessageTypes
+        Email = 0
+        Phone = 1
+    End Enum
+
+    Public Enum AlertSourceTypes
+        LockboxProcess = 0
+        BankAccountReconciliation = 1
+        BankAccountBalance = 2
+        AccountingRequest = 3
+        AccountingRequestResult = 4
+        Unit = 5
+        BankingIntegration = 6
+        ClientContact = 7
+        AutomatedBankingIntegration = 8
+        PaymentGateway = 9
+        Veltalix = 10
+        Avid = 11
+        Hydra = 12
+    End Enum
+
+    Public Enum AppliedPaymentSorting
+        PostingCodeThenDate = 0
+        DateThenPostingCode = 1
+    End Enum
+
+    Public Enum ArcStepActions
+        None = 0
+        Created = 1
+        ReadyToSendTemplate = 2
+        PrintedTemplate = 3
+        ReadyToSendDocument = 4
+        PrintedDocument = 5
+        ReadyToChargeFee = 6
+        FeeCharged = 7
+        ChangedDeadline = 8
+        ReprintedLetter = 9
+        Deleted = 10
+        AdvancedStage = 11
+        SubmittedRequiredItem = 12
+        UnSubmittedRequiredItem = 13
+        ''' <summary>
+        ''' Values are explicit, so removing this member would not renumber the others, but 14 would
+        ''' then have no name.
+        ''' </summary>
+        DONOTUSE_ReadyToPrintDocument = 14
+        EmailedLetter = 15
+        GenericAction = 16
+        EmailedDocument = 17
+        HomeownerSubmittedNewRequest = 18
+        BoardApproval = 19
+        ClearedStepAction = 20
+        BoardRejection = 21
+        HomeownerUploadComplete = 22
+    End Enum
+
+    Public Enum ArchitecturalActions
+        ''' <summary>
+        ''' These numbers differ from ArcStepActions for the same names. Created is 0 here and 1
+        ''' there, and PrintedDocument is 12 here and 5 there.
+        ''' </summary>
+        Created = 0
+        ChangedStatus = 1
+        ReadyToSendLetter = 2
+        PrintedLetter = 3
+        FeeAssessed = 4
+        ChangedDeadline = 5
+        ReprintedLetter = 6
+        Deleted = 7
+        AdvancedStage = 8
+        SubmittedRequiredItem = 9
+        UnSubmittedRequiredItem = 10
+        ReadyToPrintDocument = 11
+        PrintedDocument = 12
+    End Enum
+
+    Public Enum AssetFieldTypes
+        AssetTypeName = 0
+        BankingBeginDate = 1
+        BankingMatureDate = 2
+        BankingInterestRate = 3
+        BankingGLAccountLinkID = 4
+        Notes = 5
+        Description = 6
+        ReserveReplacementCost = 7
+        ReserveLifespan = 8
+        ReserveRemainingTime = 9
+        ReserveExpiration = 10
+        ReserveAllocation = 11
+        ReserveAllocationType = 12
+        BillableAmountToBill = 13
+        BillableLinkToUnit = 14
+        MaterialQuantity = 15
+    End Enum
+
+    Public Enum AssetPrimaryTypes
+        BankingAsset = 0
+        BillableAsset = 1
+        ReserveAsset = 2
+        MaterialAsset = 3
+    End Enum
+
+    ''' <summary>
+    ''' This enumeration contains the accounting basis choices.
+    ''' </summary>
+    Public Enum AccountingBasis
+        Cash = 0
+        Accrual = 1
+        ''' <summary>
+        ''' None is -1, so an uninitialised AccountingBasis value is 0, which is Cash.
+        ''' </summary>
+        None = -1
+    End Enum
+    ''' <summary>
+    ''' These flags indicate assignment permissions for the membership of a user group.
+    ''' </summary>
+    Public Enum AssignmentTypes
+        Assign = 0
+        Unassign = 1
+        DoNotAllow = 2
+    End Enum
+
+    ''' <summary>Formatting of the bank address</summary>
+    Public Enum BankFormatTypes
+        UnitedStates = 0
+        Canada = 1
+        Austrailia = 2
+        ''' <summary>
+        ''' OtherInternational is 999, which leaves 3 to 998 unused.
+        ''' </summary>
+        OtherInternational = 999
+    End Enum
+
+    ''' <summary>
+    ''' List of banks required to apply scan strings.
+    ''' </summary>
+    Public Enum BankTypes
+        Alliance_Bank = 0
+        Associations_Capital_Bank = 1
+        Colorado_Business_Bank = 2
+        Florida_Shores_Bank = 3
+        DalviTec_Bank = 4
+        Pacific_Premier_Bank = 5
+        Pacific_Western_Bank = 6
+        PayLease = 7
+        Silver_Gate_Bank = 8
+        Union_Bank = 9
+        US_Bank = 10
+    End Enum
+
+    ''' <summary>
+    ''' The calculation type that should be applied to the transaction record.
+    ''' </summary>
+    Public Enum BillingRecordCalcTypes
+        ''' <summary>
+        ''' Zero means Fixed, and every calculated type is negative, from -1 to -5.
+        ''' </summary>
+        Fixed = 0
+        EvenDist = -1
+        SQFT = -2
+        BillingValue = -3
+        RentalAmount = -4
+        PercentBilling = -5
+    End Enum
+
+    ''' <summary>Code representing a boolean indicator for whether to check calculate billing record</summary>
+    Public Enum BillingRecordReportOptions
+        NextRun = 0
+        AllUnits1 = 1
+        Exceptions = 2
+    End Enum
+
+    ''' <summary>
+    ''' These CaliberMainModules bring together the various module pieces so that other
+    ''' code elements understand the general module boundaries.	
+    ''' </summary>
+    Public Enum CaliberMainModules
+        ''' <summary>
+        ''' NONE is -1 and the members after it count on from there, so HOA is 0 and
+        ''' CompanyManagement is 4. An uninitialised value therefore reads as HOA, not NONE.
+        ''' </summary>
+        NONE = -1
+        HOA
+        Rental
+        Commercial
+        Timeshare
+        CompanyManagement
+    End Enum
+
+    ''' <summary>
+    ''' These are the options available on the Deposit to A/B for naming of the check.
+    ''' </summary>
+    Public Enum CheckNameOptions
+        ClientLegalName = 0
+        ClientName = 1
+        Other = 2
+    End Enum
+
+    ''' <summary>
+    ''' This enumeration displays options related to violation circumstances.
+    ''' </summary>
+    ''' <remarks>This enumeration is used on the PrintReports web page.</remarks>
+    Public Enum Circumstances
+        Normal ' Normal
+        HistoryOtherViolations
+        HistoryThisViolation
+        ChronicAbuser
+    End Enum
+
+    ''' <summary>
+    ''' Ways to handle an account numbe rwhen moving a record from AB to AR
+    ''' </summary>
+    Public Enum CleanUpTypes
+        OverwriteAccountNumber = 0
+        MoveToPriorAccountNumber = 1
+        MoveToAccountNumber2 = 2
+    End Enum
+
+    ''' <summary>
+    ''' This enumeration identifies the three types of closing that can be performed.
+    ''' </summary>
+    ''' <remarks>This enumeration is required by the three classes that will implement
+    ''' the closing:  WebClient, WebPeriod, and WebOwnerLedgers.  The numeric values
+    ''' assigned to each object are used within this class library to control the steps
+    ''' that should be followed during closing.</remarks>
+    Public Enum ClosingTypes
+        ''' <summary>
+        ''' Per the remarks, these numbers steer the closing steps, so AR 0, AP 1 and GL 2 must keep
+        ''' their values.
+        ''' </summary>
+        AR = 0
+        AP = 1
+        GL = 2
+    End Enum
+
+    ''' <summary>
+    ''' This enumeration contains the various connection types that can be applied to a client.
+    ''' </summary>
+    Public Enum ConnectionTypes
+        ''' <summary>
+        ''' None is last (5), so an uninitialised ConnectionTypes value reads as WebServiceOnly.
+        ''' </summary>
+        WebServiceOnly
+        DirectOnly
+        DirectFirstThenWebService
+        BinaryService
+        BinaryFirstThenWebService
+        None
+    End Enum
+
+    ''' <summary>
+    ''' This enumeration identifies options that are available
+    ''' for the mailing of the coupon books.
+    ''' </summary>
+    ''' <remarks>The enumerated constants are used within the CouponQueue class
+    ''' object and the JobQueue subprogram in the CaliberCouponDownload application.</remarks>
+    Public Enum CouponMailSettings
+        'NO LONGER USED
+        B = 0
+        M = 1
+        C = 2
+        X = 3
+        F = 4
+    End Enum
+
+    ''' <summary>
+    ''' This enumeration identifies the two options for coupon size.
+    ''' </summary>
+    ''' <remarks>The enumerated constants are used within the CouponQueue class
+    ''' object and the JobQueue subprogram in the CaliberCouponDownload application.</remarks>
+    Public Enum CouponSizes
+        Small = 0
+        Large = 1
+        SmallWithStub = 2
+        NONE = 3
+    End Enum
+
+
+    ''' <summary>
+    ''' This enumeration identifies the coupon types supported by the Caliber system.
+    ''' </summary>
+    ''' <remarks>The enumerated constants are used within the CouponQueue class
+    ''' object and the JobQueue subprogram in the CaliberCouponDownload application.</remarks>
+    Public Enum CouponTypes
+        ''' <summary>
+        ''' Every member after SouthData takes its value from its position, so NONE lands at 3 in
+        ''' the middle of the list and SouthDataStatementAlternateQrCode at 22. The remarks tie
+        ''' these values to CouponQueue and JobQueue, so new types belong at the end.
+        ''' </summary>
+        SouthData = 0
+        OptimalOutsourcing
+        BankACountBAM08005
+        NONE
+        InHouse
+        OptimalOutsourcingAdvancedGRG
+        BBandT
+        BankACountBAM08008
+        CentennialBank
+        LetterStream
+        BankACountBAM080081
+        BankACountBAM080051CP
+        SouthDataStatmentsOrig
+        PagePerPageCoupons
+        PagePerPageStatements
+        BankACountBAM080056
+        BankACountBAM080051Statement
+        SouthDataStatementsAlternateVISION
+        HOAMailersCoupon
+        HOAMailersDetailed
+        SouthDataCouponQrCode
+        SouthDataStatementsQrCode
+        SouthDataStatementAlternateQrCode
+    End Enum
+
+    ''' <summary>
+    ''' This enumeration identifies fields that are available on a custom form.
+    ''' </summary>
+    Public Enum CustomFieldTypes
+        Text
+        ''' <summary>
+        ''' The brackets escape VB keywords so they can serve as member names.
+        ''' </summary>
+        [Integer]
+        [Date]
+        Time
+        [Boolean]
+    End Enum
+
+    ''' <summary>
+    ''' Identifies different output files that uses custom formatting
+    ''' </summary>
+    Public Enum CustomFileOutputTypes
+        ValidationFile = 0
+    End Enum
+
+
+    ''' <summary>
+    ''' This enumeration identifies different types of customer interactions.
+    ''' </summary>
+    ''' <remarks>The ASP_Express customer generates a single temporary update
+    ''' whenever they are started up.  The Enterprise_Express customer does not
+    ''' update automatically, but receives permanent updates on a "as needed" basis. </remarks>
+    Public Enum CustomerTypes
+        ''' <summary>
+        ''' Invalid is 0, so an uninitialised CustomerTypes value reads as Invalid.
+        ''' </summary>
+        Invalid = 0
+        ASP_Full = 1
+        ASP_Express = 2
+        Enterprise_Full = 3
+        Enterprise_Express = 4
+    End Enum
+
+    ''' <summary>
+    ''' Rather than using string identifiers for the different types of dashboards, the codes
+    ''' are created as a session variable to use when a button is selected Can be used in other functions
+    ''' as well like reports
+    ''' </summary>
+    Public Enum Dashboards
+        None = 0
+        Home = 1
+        Division = 2
+        Client = 3
+        Group = 4
+        Account = 5
+        RentalGroup = 6
+        CompanyMgmtHome
+        CompanyMgmtGroup
+        CompanyMgmtClientAccount
+    End Enum
+
+
+    ''' <summary>
+    ''' Enumerates the format that dates should be returned.
+    ''' </summary>
+    Public Enum DateModifiers
+        None
+        [Short]
+        [Long]
+        [Time]
+    End Enum
+
+
+    Public Enum DateRangeTypes
+        All = 0
+        Today = 1
+        ThisWeek = 2
+        ThisMonth = 3
+        ThisQuarter = 4
+        ThisYear = 5
+        Yesterday = 6
+        LastWeek = 7
+        LastMonth = 8
+        LastQuarter = 9
+        LastYear = 10
+        Since = 11
+        Between = 12
+    End Enum
+
+
+    ''' <summary>
+    ''' This is an enumeration related to dates.
+    ''' </summary>
+    Public Enum DateTypes
+        ''' <summary>
+        ''' Long is 0 and Short is 1 here, whereas DateModifiers has Short 1 and Long 2, so values
+        ''' do not carry over between the two enums.
+        ''' </summary>
+        [Long]
+        [Short]
+    End Enum
+
+    ''' <summary>
+    ''' This is an enumeration related to the Delinquency actions.
+    ''' </summary>
+    Public Enum DelinquencyActions
+        ''' <summary>
+        ''' Everything after Created counts on implicitly, up to StatementEmailed at 14. Inserting
+        ''' an action renumbers every one after it.
+        ''' </summary>
+        Created = 0
+        ChangedStatus
+        ReadyToSendLetter
+        PrintedLetter
+        Fined
+        ChangedDeadline
+        SetHearing
+        ResetDelinquencyProcess
+        ReprintedLetter
+        Deleted
+        ReadyToSendStatement
+        StatementPrinted
+        AdvancedStage
+        ReprintedStatement
+        StatementEmailed
+    End Enum
+
+    ''' <summary>
+    ''' Enumeration of the different methods of calculating delinquency balances
+    ''' </summary>
+    Public Enum DelinquencyAmountCalculationTypes
+        OpenDelinquentAmount = 0
+        TotalOpenAmount = 1
+    End Enum
+
+    Public Enum DelinquencyEditModes
+        Master = 0
+        [Override] = 1
+    End Enum
+
+    Public Enum DelinquencyFeeCostCenterOption
+        UseCharge = 0
+        UseSpecified = 1
+    End Enum
+
+    Public Enum DelinquencyListSortTypes
+        ''' <summary>
+        ''' ToString returns these names in lower case exactly as written, and Enum.Parse matches
+        ''' case-sensitively unless ignoreCase is set.
+        ''' </summary>
+        lastname
+        [address]
+        lotnumber
+        unitnumber
+        accountnumber
+        totalbalance
+        delinquentbalance
+    End Enum
+
+    Public Enum DelinquencyMailingTypes
+        Standard = 0
+        Certified = 1
+        Both = 2
+    End Enum
+
+    Public Enum DelinquencyStatuses
+        Open = 0
+        Closed = 1
+    End Enum
+
+    Public Enum DeliveryMethods
+        None = 0
+        Mail = 1
+        Email = 2
+        ''' <summary>
+        ''' Both is 3, the sum of Mail (1) and Email (2).
+        ''' </summary>
+        Both = 3
+    End Enum
+
+    ''' <summary>
+    ''' This enumeration identifies the two types of deposits.
+    ''' </summary>
+    ''' <remarks>Deposits can occur in either AR or in the GL.</remarks>
+    Public Enum DepositTypes
+        AR = 0
+        GL = 1
+    End Enum
+
+    ''' <summary>
+    ''' The system allows for several different document approaches.
+    ''' </summary>
+    ''' <remarks>Defines the different options for storing documents.</remarks>
+    Public Enum DocumentManagementOptions
+        CaliberDB
+        OtherDB
+        FileSystem
+        Docuware
+    End Enum
+
+
+    ''' <summary>
+    ''' This enumerations controls the various merge types.
+    ''' </summary>
+    Public Enum DocumentMergeTypes
+        RTF
+        Word
+        PDF
+    End Enum
+
+
+    ''' <summary>
+    ''' Flags for the different types of documents that can be attached to records inside of Caliber
+    ''' </summary>
+    Public Enum DocumentTypes
+        Word
+        Excel
+        [PDF]
+        Picture
+        Email
+        Text
+        Other
+        Key 'key tracking is a model that tracks transfer of keys of various operation
+    End Enum
+
+
+    Public Enum EmailRecipientTypes
+        Contacts
+        ClientContacts
+        Vendors
+        Mixed
+    End Enum
+
+
+    Public Enum EmailReportTypes
+        EmailAlert = 0
+        StatementEmails = 1
+    End Enum
+
+    ''' <summary>
+    ''' This enumerated type defines the types of email addresses recognized by the system.
+    ''' </summary>
+    ''' <remarks>This enumeration is used by the WebContact class to identify
+    ''' the type of email address that relates to a contact.</remarks>
+    Public Enum EmailTypes
+        Personal
+        Work
+    End Enum
+
+    ''' <summary>
+    ''' This enumerated type classifies entry persons into categories.
+    ''' </summary>
+    ''' <remarks>This enumeration is used by the WebEntryPerson class to identify
+    ''' the entry person in relation to the client.</remarks>
+    Public Enum EntryPersonTypes
+        Spouse
+        Parent
+        Child
+        Other
+    End Enum
+
+    ''' <summary>
+    ''' Different types of errors that can be logged to the error log
+    ''' </summary>
+    Public Enum ErrorLogTypes
+        ''' <summary>
+        ''' The only member is 1, so an uninitialised value (0) has no name.
+        ''' </summary>
+        AlertOffCount = 1
+    End Enum
+
+    Public Enum ErrorMessageTypes
+        Database
+        Exception
+    End Enum
+
+    ''' <summary>
+    ''' Makes modifications to all process faster with exceptions to match other process names
+    ''' </summary>
+    Public Enum ExceptionTypes
+        [Delinquency]
+        [Billing]
+    End Enum
+
+    Public Enum FTPEncryptionTypes
+        None = 0
+        Implicit = 1
+        Explicit = 2
+    End Enum
+
+    ''' <summary>
+    ''' Field codes exist for merging data into documents.  Certain fields require special formatting of data.  
+    ''' For example, dates or dollar amount.  This class specifies a list of identifiers for which there is special formatting.
+    ''' </summary>
+    Public Enum FieldCodeFormatTypes
+        NONE = 0
+        Currency
+        DateFormat
+    End Enum
+
+    ''' <summary>
+    ''' Flag indicating the current state for all types of forms.
+    ''' </summary>
+    Public Enum FormStates
+        NoChange = 0
+        [New] = 1
+        Modified = 2
+        Deleted = 3
+    End Enum
+
+    Public Enum Frequencies
+        Monthly = 0
+        Quarterly = 1
+        SemiAnnually = 2
+        Annually = 3
+        Daily = 4
+    End Enum
+
+    Public Enum GLHistoryOptions
+        AllHistory = 0
+        CurrentYear = 1
+        PastXMonths = 2
+    End Enum
+
+    ''' <summary>
+    ''' This enumeration identifies the types of sources that can act as an ID for the owner.
+    ''' </summary>
+    Public Enum IDSources
+        State = 0
+        Federal = 1
+        School = 2
+        Other = 3
+    End Enum
+
+    Public Enum InsuranceTypes
+        Liability = 0
+        WorkersCompensation = 1
+        OfficersAndDirectors = 2
+    End Enum
+
+    ''' <summary>
+    '''  Related to the process of auto-calculating interest throughout Caliber
+    ''' </summary>
+    Public Enum InterestIntervals
+        Month
+        Day
+        Year
+    End Enum
+
+    Public Enum InterestProcessErrorTypes
+        <Description("Applications")> Application
+        <Description("AR Transactions")> ARTransaction
+        <Description("Posting Codes")> PostingCode
+        <Description("Processing")> Processing
+        <Description("General SQL")> SQLError
+        <Description("Other")> Other
+    End Enum
+
+    Public Enum InvoiceActionTypes
+        Posted
+        Reversed
+    End Enum
+
+    ''' <summary>
+    ''' Tracks possible payment statuses and also possible invoice status on the invoice
+    ''' module.
+    ''' </summary>
+    Public Enum InvoicePaymentStatuses
+        None = 0
+        Partial_Payment
+        Fully_Paid
+        Overpaid
+        Voided
+    End Enum
+
+    ''' <summary>
+    ''' These flags are used to describe the status of the invoice while it is passing through
+    ''' different stages of the workflow process.
+    ''' </summary>
+    Public Enum InvoiceStatuses
+        ''' <summary>
+        ''' Created through Rejected are one higher here than the matching WorkFlowActionTypes
+        ''' members. ReadyToPay is 9 here but 8 there, and 9 there is InvoicePaid, so converting
+        ''' between the two enums needs a name-by-name mapping, not a cast. ShowAllUnpaid (0) and
+        ''' ShowAll (18) are filter choices that sit outside the workflow states.
+        ''' </summary>
+        ShowAllUnpaid = 0
+        Created = 1
+        Received = 2
+        Validated = 3
+        OnHold = 4
+        PostedToGL = 5
+        APApproved = 6
+        MgrApproved = 7
+        BoardApproved = 8
+        ReadyToPay = 9
+        Rejected = 10
+        Voided = 11
+        PartiallyPaid = 12
+        FullyPaid = 13
+        Overpaid = 14
+        AwaitingAPApproval = 15
+        AwaitingMgrApproval = 16
+        AwaitingBoardApproval = 17
+        ShowAll = 18
+    End Enum
+
+
+    ''' <summary>
+    ''' This enumeration identifies the document types for the lockbox system.
+    ''' </summary>
+    Public Enum LockboxDocumentTypes
+        Check = 0
+        ePayment
+        Coupon
+    End Enum
+
+
+    ''' <summary>
+    ''' This enumeration identifies the file formats for the lockbox system.
+    ''' </summary>
+    Public Enum LockboxOutputTypes
+        ''' <summary>
+        ''' Value 1 has no member, and NONE is 11, in the middle of the range. An uninitialised
+        ''' value reads as CABBank.
+        ''' </summary>
+        CABBank = 0
+        FirstAssociationBank = 2
+        USBankCA = 3
+        USBankRevised2 = 4
+        FloridaSHoresBank = 5
+        Paylease = 6
+        ColoradoBusinessBank = 7
+        AllianceBank = 8
+        AssociationCapitalBank = 9
+        UnionBank = 10
+        NONE = 11
+        PacificPremierBank = 12
+        SilverGateBank = 13
+        CaliberDefault = 14
+        FISERV = 15
+        PacWesternBank = 16
+        SmartStreet = 17
+        StateBankAndTrust = 18
+        USBankOH = 19
+        PacificPremierKLIK = 20
+        AllianceBankXML = 21
+        PacificPremierAutomated = 22
+        CustomOutput = 23
+        RevoPay = 24
+    End Enum
+
+    ''' <summary>
+    ''' Enumeration of source types that lockbox data can be processed from
+    ''' </summary>
+    Public Enum LockboxSources
+        DataVault
+        BankFile
+        ELMENIAConnectLive
+    End Enum
+
+    ''' <summary>
+    ''' This enumeration identifies two different forms of logging entries.
+    ''' </summary>
+    ''' <remarks>Two different types of entries to the log are recognized:
+    ''' an Action, in which a specific action was taken against a record,
+    ''' or an ErrorItem, in which an error was encountered during the processing
+    ''' of a record.</remarks>
+    Public Enum LogEntryTypes
+        Action = 0
+        ErrorItem = 1
+    End Enum
+
+    ''' <summary>
+    ''' This enumeration is designed to contain the possible reference tables for which
+    ''' the transaction log might capture data.
+    ''' </summary>
+    Public Enum LogRefTypes
+        Invoice = 0
+        Payment = 1
+    End Enum
+
+    Public Enum MCBBillingCalcType
+        Fixed
+        AmountPer
+        Time
+    End Enum
+
+
+    Public Enum MCBBillingTypesTypes
+        Management_Fees = 0
+        Pass_Through_Fees = 1
+        Addl_Services = 2
+        Time = 3
+    End Enum
+
+
+    Public Enum MCBChargeStatus
+        ''' <summary>
+        ''' Posted and Cancelled carry no Description attribute.
+        ''' </summary>
+        <Description("Pending Review")> PendingReview
+        <Description("Ready to Post")> ReadyToPost
+        Posted
+        Cancelled
+    End Enum
+
+
+    Public Enum MCBTransactionType
+        Invoice
+        Payment
+        <Description("Non-Billable")> NonBillable
+    End Enum
+
+    Public Enum MMContactDefaultTypes
+        ''' <summary>
+        ''' Values start at 1, so 0 has no name.
+        ''' </summary>
+        PrimaryOwner = 1
+        Owner = 2
+        NonOwner = 3
+    End Enum
+
+    Public Enum MVCMappingTypes
+        GoogleMaps = 0
+        OriginalMaps = 1
+        NoMap = 2
+    End Enum
+
+    ''' <summary>
+    ''' These are the values that can be stored in the ACTIONS field of the MAINTENANCE_STATUS_LISTING.
+    ''' </summary>
+    Public Enum MaintenanceActions
+        ''' <summary>
+        ''' Per the summary, these values are stored in the ACTIONS field, so only append new
+        ''' actions. ChangedDeadline is 4 here but 5 in ViolationActions and DelinquencyActions, so
+        ''' actions from one enum cannot be read as the other.
+        ''' </summary>
+        Created = 0
+        ChangedStatus
+        ReadyToSendWorkOrder
+        PrintedWorkOrder
+        ChangedDeadline
+        ReprintedWorkOrder
+        Deleted
+    End Enum
+
+    ''' <summary>
+    ''' Each member is a distinct power of two, so several statuses fit in one number; for example,
+    ''' Open Or PastDue = 3. The enum has no Flags attribute, so ToString on a combined value
+    ''' returns the digits, not member names. MaintenanceStatuses numbers the same names 0 to 3, so
+    ''' a cast between the two changes the meaning: status Closed (1) becomes bitmask Open.
+    ''' </summary>
+    Public Enum MaintenanceBitmasks
+        Open = 1
+        PastDue = 2
+        Closed = 4
+        Monitored = 8
+        ServiceRequest = 16
+    End Enum
+
+    Public Enum MaintenanceStatuses
+        Open = 0
+        Closed = 1
+        Monitored = 2
+        ServiceRequest = 3
+    End Enum
+
+    Public Enum MappingTypes
+        Unit = 0
+        CommonArea
+        Asset
+        SubGroup
+    End Enum
+
+    Public Enum MaritalStatuses
+        [Single] = 0
+        Married = 1
+        Divorced = 2
+        Widowed = 3
+        Separated = 4
+    End Enum
+    ''' <summary>
+    ''' options for reversing applications on AR transactions
+    ''' </summary>
+    ''' <remarks>OriginalDateIgnoreClosedPeriods - posts the reversal on the original date even if prior period is closed
+    ''' OriginalDateRespectClosedPeriods - posts the reversal on the original date unless prior period is closed. If the prior period is closed, post reversal on next open period
+    ''' SpecifiedDate - posts the reversal on an entered posting date</remarks>
+    Public Enum MassApplicationReversalOptions
+        OriginalDateIgnoreClosedPeriods = 0
+        OriginalDateRespectClosedPeriods = 1
+        SpecifiedDate = 2
+    End Enum
+
+    ''' <summary>
+    ''' This enumeration is utilized on the Files on Account page.
+    ''' </summary>
+    Public Enum NameOptions
+        FirstOwner
+        SecondOwner
+        Entity
+        Both
+    End Enum
+
+    ''' <summary>
+    ''' This enumeration contains the different types of notes.
+    ''' </summary>
+    ''' <remarks>This enumeration is required by the WebNote class object to identify
+    ''' the type of note.  The note type specifies the table with which
+    ''' this note resides.</remarks>
+    Public Enum NoteTypes
+        'These are all types of objects that can have a note attached
+        Violation
+        ''' <summary>
+        ''' Violation is declared first and is therefore 0, and Undefined is 12. An uninitialised
+        ''' NoteTypes value reads as Violation, not Undefined. Values follow declaration order, so
+        ''' new members belong at the end.
+        ''' </summary>
+        CommonArea
+        Client
+        Group
+        Unit
+        Vendor
+        Maintenance
+        UnitAccount
+        Invoice
+        Delinquency
+        ClientContact
+        Architectural
+        Undefined
+    End Enum
+
+    ''' <summary>
+    ''' These are the different states an object can be in.
+    ''' </summary>
+    Public Enum ObjectStates
+        ''' <summary>
+        ''' These values match FormStates name for name, NoChange 0 through Deleted 3.
+        ''' </summary>
+        NoChange = 0
+        [New]
+        Modified
+        Deleted
+    End Enum
+
+    ''' <summary>
+    ''' This enumeration stores the types of objects available who can host logs, notes, and other objects.
+    ''' </summary>
+    ''' <remarks>Not all objects are listed here.</remarks>
+    Public Enum ObjectTypes
+        ''' <summary>
+        ''' Every value before Statement comes from its position in the list. None is 12, not 0, so
+        ''' an uninitialised ObjectTypes value holds Division.
+        ''' </summary>
+        Division 'DO NOT CHANGE ORDER
+        Client
+        Group
+        Unit
+        CommonArea
+        Violation
+        Maintenance
+        DivisionType
+        ClientType
+        GroupType
+        User
+        Role
+        None
+        UnitAccount
+        Vendor
+        VendorContact
+        VendorNote
+        VendorActivityType
+        Invoice
+        InvoiceLineItem
+        CheckSetting
+        Payment
+        Note
+        NoteCategory
+        Contact
+        ClientContact
+        FamilyMember
+        PicRec
+        Employee
+        BillingRecord
+        StatementLayout
+        Template
+        KBCategory
+        KBItem
+        NotificationProcess
+        NotificationStage
+        KBItemOverride
+        KBItemProcessOverride
+        CCR
+        ViolationAction
+        Hearing
+        Fine
+        PrintedDocument
+        ProblemAction
+        AdHocProblem
+        WebDocContact
+        WebCommContact
+        Delinquency
+        WebDocVendor
+        WebDocBoard
+        WebCommVendor
+        WebCommBoard
+        VendorInsurance
+        Architectural
+        PassBadgeKey
+        Vehicle
+        Pet
+        ContactAlternateAddress
+        Material
+        TimeMaterialEntry
+        EmergencyContact
+        Inspection
+        MaintenanceCategory
+        MaintenanceLocation
+        MaintenanceCompanyInvoice
+        MaintenanceCompanyInvoiceLineItem
+        VendorCreditMemo
+        Version
+        VersionChange
+        DelinquencyStage
+        Deposit
+        DepositItem
+        Insurance
+        WebDocument
+        DepositSlipSetting
+        MultiUnitOwner
+        CustomFieldCode
+        EscrowDocument
+        UnitArchitectural
+        Phone
+        Email
+        ThirdParty
+        ReportCoverSheet
+        GLDeposit
+        AutomatedScheduledItem
+        MiscellaneousLetters
+        ArchitecturalStage
+        ''' <summary>
+        ''' Division through ArchitecturalStage count up from 0, so ArchitecturalStage is 86 and no
+        ''' member has 87 or 88. Statement restarts the count at 89, and Applicant (90) through
+        ''' Document (97) follow it, which leaves only 98 free below Other at 99. Three more members
+        ''' before Statement would give one of them 89, the same as Statement. Two more after
+        ''' Document would give the second one 99, the same as Other. VB accepts duplicate enum
+        ''' values without any error.
+        ''' </summary>
+        Statement = 89
+        Applicant
+        ActionLetter
+        ClientContactGroup
+        BankReconciliation
+        EmployeeEmailSignature
+        EmailSetting
+        ChargebackNotice
+        Document
+        Other = 99
+    End Enum
+
+
+    ''' <summary>
+    ''' Enumeration list of available office version formats (and associated version format numbers)
+    ''' </summary>
+    Public Enum OfficeVersions
+        None = 0
+        ''' <summary>
+        ''' The values are not consecutive: Office2007 is 12 and Office2010 is 14, with no 13.
+        ''' </summary>
+        Office95 = 7
+        Office97 = 8
+        Office2000 = 9
+        Office2002XP = 10
+        Office2003 = 11
+        Office2007 = 12
+        Office2010 = 14
+        Office2013 = 15
+    End Enum
+
+
+    ''' <summary>
+    ''' This enumeration defines the different flags that can be represented in the OPT_OUT field for a
+    ''' contact within the OWNERS table.
+    ''' </summary>
+    ''' <remarks>Note that the ALL setting is designed to promote easier coding for those who need to
+    ''' set/get the values for this field.</remarks>
+    Public Enum OptOutTypes
+        '-- STATIC OPT OUT VALUES ----
+        '-- CAN RELY ON THESE VALUES, EVEN
+        '-- IF THE OTHER VALUES CHANGE  ----
+        [Name] = 0 ' Do not release on letter
+        ''' <summary>
+        ''' These values are consecutive, not powers of two. UnitAddress Or MailingAddress gives 3,
+        ''' which is Phone, so combining options bitwise cannot tell them apart.
+        ''' </summary>
+        UnitAddress = 1 ' Do not release on letter
+        MailingAddress = 2 ' Do not release on letter
+        Phone = 3 ' Do not show phone, cell, fax
+        Email = 4 ' Do not show email
+        FamilyMembers = 5 ' Do not show family members
+        ''' <summary>
+        ''' ALL takes its value from the line above, so it is 6, while Photo is set to 7 explicitly.
+        ''' Adding a member between FamilyMembers and ALL would push ALL to 7, the same value as
+        ''' Photo.
+        ''' </summary>
+        ALL ' To allow, but not count on, all options selected.
+        Photo = 7
+    End Enum
+
+    Public Enum OptionalSettingSecurity
+        None = 0
+        [Notify]
+        [Force]
+    End Enum
+
+    ''' <summary>
+    ''' This enumeration identifies the different types of scan images.
+    ''' </summary>
+    ''' <remarks>Scan images that are processed by the lockbox system are designed
+    ''' to receive payment.  Therefore, it seems unrealistic that a scan image
+    ''' would be anything else but check.  This is different from the PaymentImage class,
+    ''' which stores image details that can be used as a proof of payment.</remarks>
+    Public Enum PaymentImageTypes
+        Check = 0
+        Stub
+    End Enum
+
+    ''' <summary>
+    ''' This enumeration identifies the various types of payment that may be entered into the system.
+    ''' </summary>
+    ''' <remarks>Payment types less than zero can never be applied to a transaction,
+    ''' since they are meant to act as a non-payment entry.  The AP payment
+    ''' values that are attached to the 2^x enumerated values remain
+    ''' constant because they are embedded directly in GPS.</remarks>
+    Public Enum PaymentTypes
+        ''' <summary>
+        ''' Cash through SystemCredit take implicit values 0 to 8 in declaration order. Inserting or
+        ''' moving one of them renumbers every member after it. The AP values are a separate series:
+        ''' each is a distinct power of two from 1 to 8192, so a sum of them identifies exactly one
+        ''' set of payment types. For example, Check plus ACH gives 2 + 128 = 130.
+        ''' </summary>
+        <Custom(PAYMENT_TYPE_AP_VALUE, "1")> Cash = 0 ' Received = 1, but we do not want to allow this in the future table
+        <Custom(PAYMENT_TYPE_AP_VALUE, "2")> Check
+        <Description("Money Order")>
+        <Custom(PAYMENT_TYPE_AP_VALUE, "4")> MoneyOrder
+        <Description("Credit Card")>
+        <Custom(PAYMENT_TYPE_AP_VALUE, "8")> CreditCard
+        <Description("Cashiers Check")>
+        <Custom(PAYMENT_TYPE_AP_VALUE, "16")> CashiersCheck
+        <Custom(PAYMENT_TYPE_AP_VALUE, "32")> PayPal
+        <Description("Wire Transfer")>
+        <Custom(PAYMENT_TYPE_AP_VALUE, "64")> WireTransfer
+        <Custom(PAYMENT_TYPE_AP_VALUE, "128")> ACH
+        <Description("System Credit")>
+        <Custom(PAYMENT_TYPE_AP_VALUE, "256")> SystemCredit
+        ''' <summary>
+        ''' From here on the values are explicit and negative, -1 down to -10, and per the remarks
+        ''' they never apply to a transaction. ManualCheck, Online, CentralDisbursing,
+        ''' CreditMemoApplied and TBD carry no AP value.
+        ''' </summary>
+        <Description("Manual Check")> ManualCheck = -1 ' does not require a bank and will create a check entry in AP
+        Online = -2
+        <Description("Central Disbursing")> CentralDisbursing = -3
+        <Description("Credit Memo Applied")> CreditMemoApplied = -4
+        ''' <summary>
+        ''' The AP value cannot be worked out from the enum value. API is -5 here but 8192 as an AP
+        ''' value, and ThirdPartyVendor is -6 but 4096.
+        ''' </summary>
+        <Custom(PAYMENT_TYPE_AP_VALUE, "8192")> API = -5
+        <Description("Third Party Vendor")>
+        <Custom(PAYMENT_TYPE_AP_VALUE, "4096")> ThirdPartyVendor = -6
+        <Custom(PAYMENT_TYPE_AP_VALUE, "2048")>
+        <Description("Mutual Pay")> MutualPay = -7
+        TBD = -8 ' when PaymentType is To be determined ie scheduled payment
+        <Description("Veltalix")>
+        <Custom(PAYMENT_TYPE_AP_VALUE, "512")> Veltalix = -9
+        <Description("Avid")>
+        <Custom(PAYMENT_TYPE_AP_VALUE, "1024")> Avid = -10
+    End Enum
+
+    Public Enum PaymentValidationCodes
+        ''' <summary>
+        ''' Each code's value is its number minus 99; for example, PAY100 = 1 and PAY114 = 15. Zero
+        ''' has no code.
+        ''' </summary>
+        PAY100 = 1 '"ID_No_Trans"
+        PAY101 = 2 '"ID_No_Bank"
+        PAY102 = 3 '"ID_Part_Def_on_Inv"
+        PAY103 = 4 '"ID_Part_Undef_on_Inv"
+        PAY104 = 5 '"AR_Overpayment"
+        PAY105 = 6 '"AR_Bad_Acct_orNegAmount"
+        PAY106 = 7 '"ID_Part_Defined_on_ARTrans"
+        PAY107 = 8 '"AR_Duplicate_Check_in_List"
+        PAY108 = 9 '"AR_Duplicate_Found"
+        PAY109 = 10 '"ID_Payment_Matches"
+        PAY110 = 11 '"AR_Prior_Account_Number_Added"
+        PAY111 = 12 '"AR_Old_Account_Log_Entry_Needed"
+        PAY112 = 13 '"AR_Num1_Matches_Num2_On_Record"
+        PAY113 = 14  '"AR_Nonspecific_Prior_Account_Number"
+        PAY114 = 15 '"AB_ID_Processing_Failure"
+    End Enum
+
+    Public Enum PeriodClosingTypes
+        Tiered
+        SingleStep
+    End Enum
+
+
+    Public Enum PlatMapModes
+        Compliance
+        Maintenance
+        Delinquency
+        Architectural
+    End Enum
+
+
+    Public Enum PolyTypes
+        Unit = 0
+        CommonArea = 1
+        MultiLevelObject = 2
+    End Enum
+
+    Public Enum PositivePayOutputTypes
+        NONE = 0
+        PacificPremierBank = 1
+        CABBank1 = 2
+        AssociationCapitalBank = 3
+        CaliberDefault = 4
+        UnionBank = 5
+        CIT = 6
+        Servis = 7
+        TruistBank = 8
+        WebsterBank = 9
+        CaliberDefaultExpanded = 10
+        BankUnited = 11
+    End Enum
+
+    Public Enum PostingCodeTypes
+        Charge = 0
+        Credit = 1
+    End Enum
+
+    Public Enum PrePopulateTypes
+        Units = 0
+        CCRs
+        CommonAreas
+        ViolationSetup
+        MaintenanceSetup
+        Vendors
+    End Enum
+
+    Public Enum PrimaryArchitecturalStatuses
+        ''' <summary>
+        ''' (0 - 1), (0 - 2) and (0 - 3) evaluate to -1, -2 and -3, so all three statuses are below
+        ''' zero.
+        ''' </summary>
+        Initiated = (0 - 1)
+        Approved = (0 - 2)
+        Rejected = (0 - 3)
+    End Enum
+
+    ''' <summary>
+    ''' This enumeration defines the different entry points into the PrintWizard.aspx page.
+    ''' Level of page entry is explicitly defined in order to avoid possible change of enumerated type values.
+    ''' </summary>
+    Public Enum PrintContextTypes
+        None = 0
+        Violation = 1
+        MaintenanceProblem = 2
+        Delinquency = 3
+        Architectural = 4
+    End Enum
+
+    ''' <summary>
+    ''' This enumeration is designed to contain the codes for the different types of documents that can print.
+    ''' </summary>
+    Public Enum PrinterSettingsDocTypes
+        Check
+        Coupon
+        Irs1099Misc
+        Irs1096
+        DepositSlip
+        Irs1099Nec
+    End Enum
+
+    Public Enum PrintingProviders
+        None = 0
+        LetterStream
+        OptimalOutsourcing
+        PagePerPage
+        SouthData
+        HOAMailers
+        BankACount
+    End Enum
+
+
+    Public Enum QrCampaigns
+        ''' <summary>
+        ''' Neither member is 0, so an uninitialised value has no name.
+        ''' </summary>
+        Statement = 1000
+        Coupon = 10000
+    End Enum
+
+    ''' <summary>
+    ''' This enumeration contains the various sources for where an owner may have
+    ''' been referred.
+    ''' </summary>
+    ''' <remarks>This enumeration is required by the WebOwner class object to contain
+    ''' a listing of those constants that can be used for the REFERRED_BY field.</remarks>
+    Public Enum ReferralSources
+        Internet = 0
+        Magazine
+        Newspaper
+        StoppedBy
+        Other
+    End Enum
+
+    ''' <summary>
+    ''' This enumeration identifies the different types of reports that can process within the financial system.
+    ''' </summary>
+    ''' <remarks>This enumeration is required by the WebReportGroup object so that it knows
+    ''' which method is used to generate a particular report.</remarks>
+    Public Enum ReportTypes
+        ''' <summary>
+        ''' Every report takes an implicit value from its position, starting at 0. Inserting one
+        ''' anywhere but the end renumbers every report after it.
+        ''' </summary>
+        ARAging
+        ARAgingDetail
+        BalanceSheet
+        BalanceSheetCC
+        IncomeStatementCC
+        Lockbox
+        Reconciliation
+        APAging
+        CustomOption
+        HomeownerReport
+        PrepaidReport
+        GeneralLedgerOrig
+        TransactionHistory
+        CheckRegister
+        BudgetComparison
+        ViolationLog
+        MaintenanceLog
+        DelinquencyPostReport
+        BudgetComparisonCC
+        ReserveStatement
+        ArAgingDetailByPC
+        BillingRecordPreview
+        BillingRecordItems
+        DataGridReport
+        ACHReport
+        GLTrialBalance
+        ClientListByCounty
+        ClientListByManager
+        HomeownerResaleReport
+        CashApplicationReport
+        APDistributionToGLReport
+        BalanceSheetComparison
+        IncomeStatementComparison
+        VendorReport
+        SetupReport
+        Insurance
+        IncomeStatementGrouped
+        IncomeStatementTrend
+        ContactBasedReport
+        EmergencyContactReport
+        ParkingReport
+        VehicleReport
+        OwnerContactReport
+        ActiveClientUnitCountReport
+        InvoiceLog
+        GeneralLedgerBYCCReport
+        CentralDisbursingTransferReport
+        EmployeeUsage
+        BalanceSheetAlternate
+        TAcctBreakdownByPostingCode
+        HomeownerActivityReportBasic
+        KnowledgeBaseReport
+        PELRAVELBudgetComparison
+        CaliberWebUsageReport
+        BillingRecordExceptions
+        VendorListReport
+        GLTrailBalanceCC
+        JournalEntryReport
+        PassBadgeKeyReport
+        FineReport
+        APIChangeLog
+        PetReport
+        OwnerLedgers
+        FactSheet
+        MelretroManagementBalanceSheet
+        CashFlowStatement
+        PELRAVELCashFlowReport
+        GeneralLedgerBasic1
+        GeneralLedgerBasicbyCC
+        IxrivoCustomBalanceSheet
+        HomeLevelClientGLReport
+        PELRAVELBudgetProjectionReport
+        ReserveStatementCC
+        ARAgingDetailByTAcct
+        KeysCustomViolationReport
+        BellanexBudgetComparison
+        GLAllJEEntriesReport
+        PrepaidReportbyTAcct
+        PendingOneTimeACHReport
+        HTMLREPORT
+        EscrowDocsReport
+        RentRollReport
+        LeaseExpiration
+        CashApplicationReportByCC
+        LeaseProfile1
+        BankBalanceSummaryByCostCenter
+        DriveOrderList
+        PrepaidAndARDual
+        FullCheckRegister
+        invoiceProofReport
+        RentRollDetailed
+        GridViewReport
+        DepositBatchPostReport
+        CaliberWebUsageSummary
+        CaliberWebUsageDetails
+        PELRAVELBudgetDetailReport
+        UnitReport
+        VacantClosings1
+        CashReceivedReport
+        ClientLockboxCodeListing1
+        DepositList
+        MaintenanceCompanyInvoiceReport
+        VendorIDReport1
+        SecurityDeposits
+        PELRAVELBudgetSummaryReport
+        GenericReportHolder
+        OwnerRoster
+        CaliberWebUserNameReport
+        CaliberWebMailingReport
+        ReconciliationOutstandingOnly
+        ExceptionReport
+        AnnualBudgetReport
+        ARTransactionBasedReport
+        MailingMatrixReport
+        UnitPhotoReport
+        PELRAVELBudgetComparisonByCC
+        PELRAVELBudgetDetailReportByCC
+        PELRAVELBudgetProjectionReportByCC
+        PELRAVELCashFlowReportByCC
+        LettersReport
+        BillingRunVerification
+        BudgetComparison12Months
+        CashFlowStatementCC
+        BankStatements
+        BankReconciliationReportsFull
+        SignInSheet
+        BudgetComparisonAltSort
+        IncomeStatementYearlyComparison
+        IncomeStatementTrendByPeriod
+        HomeLevelApprovedBudgetReport
+        CashFlowReportByPeriod
+        AccountNotesReport
+        ARAgingSummaryByPostingCode
+        HomeBankInfoReport1
+        BankReconciliationReportsOutstandingOnly
+        ACHBatchReport
+        InvoiceSummaryPage
+        HomeownerActivityReportDetailed
+        CalPayReport
+        KnowledgeBaseDetailed
+        DataTableReport
+        PyramidRentRoll
+        PyramidRentRollDetail
+        HomeLevelClientAccountActivityReport1
+        BudgetEvaluationReport
+        MassAdvanceReport
+        AlertHistory
+        EmailAlertReport
+        BudgetComparisonSummary
+        IncomeStatementYearlyComparisonSummary
+        HomeownerActivityReportBasicCC
+        HomeownerActivityReportDetailedCC
+        ARAgingBySingleCC
+        ARAgingDetailBySingleCC
+        ARAgingDetailByTAcctAndSingleCC
+        ARAgingSummaryByPostingCodeAndSingleCC
+        CashStatement
+        MutualPayBankAccounts
+        MutualPayVendors
+        RentRollReportCC
+        RentRollDetailedCC
+        FullCheckRegisterSingleAccount
+        ClientClosingReport
+        Home1099Report
+        CorporateAccountingLetterReport
+        CorporateAccountingInvoiceReport
+        CorporateAccountingDelinquencyReport
+        CorporateAccountingMgmtFeeReport
+        CorporateAccountingVendorReport
+        ArchitecturalLog
+        TimeTrackingReport
+        IncomeStatementComparisonByCC
+        InterestProcessErrors
+        MaintenanceReport
+        IncomeStatementComparisonCombined
+        ViolationReport
+        BudgetPlanningReport
+        ArchitecturalReport
+        AchCynoViaSchedulepaymentReport
+        APDistributionToGLReclassReport
+        ApBankAccountReport
+        ApVendorReport
+        CorporateAccountingARAgingReport
+        CTAClientContactReport
+        CTAClientInformationReport
+        BoardPacketReport
+    End Enum
+
+    Public Enum ReportsToolboxTypes
+        Client = 0
+        Home = 1
+        Group = 2
+        CorporateAccounting = 3
+    End Enum
+
+    Public Enum RequestedBy
+        Inspector
+        Manager
+        Web
+        Owner
+        Occupant
+    End Enum
+
+    ''' <summary>
+    ''' Intervals for automated reserve expense allocations
+    ''' </summary>
+    Public Enum ReserveAllocationTypes
+        ''' <summary>
+        ''' Monthly is 1 here but 0 in Frequencies and StatementFrequencies, because None takes 0.
+        ''' </summary>
+        None
+        Monthly
+        Quarterly
+        Annually
+    End Enum
+
+    ''' <summary>
+    ''' This enumeration identifies the different types of letters that can be saved from the workflow systems.
+    ''' </summary>
+    ''' <remarks>These options are available when a user has chosen to save a document.</remarks>
+    Public Enum SaveLetterOptions
+        None = 0
+        All = 1
+        MostRecent = 2
+    End Enum
+
+    Public Enum ScanLineTypes
+        CABBank = 0
+        USBankCA = 1
+        KleinBank1 = 2
+        SmartStreet = 3
+        UnionBank = 4
+        AssociationCapitalBank = 5
+        PacificPremierBank1 = 6
+        SeacoastCommerceBank = 7
+        StateBankAndTrust1 = 8
+        USBankOH = 9
+        GreenBank1 = 10
+        AllianceAssociationBank1 = 11
+        ClickPay = 12
+        Webster = 13
+        CheckAlt = 14
+    End Enum
+
+    Public Enum ScheduleIntervals
+        Month
+        Week
+        Day
+        Hour
+        Minute
+        DailyAt
+        WeeklyAt
+        MonthlyAt
+    End Enum
+
+    Public Enum ScheduleItemOutputTypes
+        LocalFile = 0
+        SFTP = 1
+        FTPoverSSL = 2
+        SmartStreetAutoUpload = 3
+        TALBEROAutomated = 4
+        UploadViaAPI = 5
+    End Enum
+
+    ''' <summary>
+    ''' Represents different types of parameters that can be passed to scheduled items 
+    ''' </summary>
+    Public Enum SchedulerParamTypes
+        ''' <summary>
+        ''' Every parameter takes an implicit value from its position. Inserting one anywhere but
+        ''' the end renumbers every parameter after it.
+        ''' </summary>
+        ValidationClientID
+        ValidationBankID
+        ValidationOutputType
+        ValidationRemoveTacct
+        ValidationIncludeCurrent
+        ValidationIncludePrior1
+        ValidationIncludeAccountNumber2
+        ValidationSFTPHostName
+        ValidationSFTPUserName
+        ValidationSFTPPassword
+        ValidationEmailNotification
+        ValidationFileOutputType1
+        ACHOneTime
+        ACHBankID
+        ACHAllCharges
+        ACHDaysBackToIncludeCharges
+        ACHEffectiveDateDayCount
+        ACHClientID
+        ACHAlternateDescription
+        ACHIncludeManualAmounts
+        ACHIncludeOnHoldUnitAccounts
+        ACHOutputLocation
+        ACHUserName
+        ACHPassword
+        ACHEmailNotification
+        ACHUseFTP
+        APPClientID
+        APPEmailNotification
+        ValidationSFTPPort
+        ValidationFileNameConvention
+        ValidationSTOPFileNameConvention
+        ValidationSFTPDirectory
+        ValidationSFTPStopDirectory
+        PositivePayClientID
+        PositivePayBankID
+        PositivePaySFTPHostName
+        PositivePaySFTPUserName
+        PositivePaySFTPPassword
+        PositivePayEmailNotification
+        PositivePayOutputType
+        PositivePaySFTPPort
+        PositivePayFileNameConvention
+        PositivePaySFTPDirectory
+        FTPEncryptionType
+        AutoRecSFTPUserName
+        AutoRecSFTPPort
+        AutoRecSFTPPassword
+        AutoRecSFTPHostName
+        AutoRecSFTPDirectory
+        AutoRecOutputType
+        AutoRecFileNameConvention
+        AutoRecEmailNotification
+        AutoRecClientID
+        AutoRecBankID
+        AutoRecImportTypeID
+        AutoRecItemClientID
+        AutoRecItemClientName
+        AutoRecItemAccountNumber
+        AutoRecItemUserName
+        AutoRecItemPassword
+        CouponQueueClientID
+        CouponQueueSFTPHostName
+        CouponQueueSFTPPassword
+        CouponQueueSFTPPort
+        CouponQueueSFTPUserName
+        CouponQueueEmailNotification
+        CouponQueueSFTPDirectory
+        CouponQueueFileDirectory
+        CouponQueueFileNameConvention
+        CouponQueueFileOutputType
+        CustomerSoftwareUpdateNotification
+        ValidationInclude9Digit
+        ValidationInclude10Digit
+        ValidationIncludeSecondOwner
+        BankStatementBankType
+        BankStatementSFTPHostName
+        BankStatementSFTPUsername
+        BankStatementSFTPPassword
+        BankStatementSFTPPort
+        BankStatementDirectory
+        BankStatementFileOutputType
+        BankStatementEmailNotification
+        AutoBankInt_Lockbox_Process
+        AutoBankInt_Lockbox_UsePriorAccountNumbers
+        AutoBankInt_Lockbox_UseTodayAsPostingDate
+        AutoBankInt_Lockbox_UseCustomDefinition
+        AutoBankInt_Lockbox_CustomDefinitionText
+        AutoBankInt_Transactions_Process
+        AutoBankInt_Transactions_AlertForNSF
+        AutoBankInt_Statements_AlertForNew
+        AutoBankInt_Deadline_SendAlert
+        AutoBankInt_Deadline_Time
+        AutoBankInt_Bank
+        AutoBankInt_Processing_StartDate
+        AutoBankInt_ConnectLive_Username
+        AutoBankInt_ConnectLive_Password
+        SSHKeyPassword
+        ChargebackFromDate
+        ChargebackToDate
+        ChargebackIncludeDoc
+        ChargebackClientId
+        ChargebackBankId
+        AutoBankInt_Chargebacks_Process
+    End Enum
+
+    ''' <summary>
+    ''' This enumeration identifies different types of searches.
+    ''' </summary>
+    Public Enum SearchTypes
+        OwnerLastName1
+        OwnerFirstName1
+        StreetAddress
+        OwnerMailingAddress1
+        LotNumber
+        UnitNumber
+        AccountNumber
+        Division
+        Client
+        [Group]
+        ClientCode
+        GroupCode
+        InvoiceNumber
+        CheckNumberAP
+        CheckNumberAR
+        ViolationNumber
+        WorkOrderNumber
+        VendorName
+        SecurityCode
+        PriorAccountNumber
+        PassBadgeKey
+        VehicleLicense
+        ParkingSpaces
+        Entity
+        AccountNumber2
+        ContactLastName
+        ContactFirstName
+        ContactMailingAddress
+        EmailAddress
+        PhoneNumber
+        VendorTaxIDNumber
+        Block
+    End Enum
+
+    ''' <summary>
+    ''' This enumeration defines the various sex options for an owner.
+    ''' </summary>
+    ''' <remarks>Constants listed in this enumeration are utilized by the WebOwner
+    ''' class to fill in the proper entries for the GENDER field within the OWNERS table.</remarks>
+    Public Enum Sex
+        Male = 0
+        Female = 1
+        Unspecified = 2
+    End Enum
+
+    ''' <summary>
+    ''' These are the various types of drawing that can be made upon a site_diagram.
+    ''' </summary>
+    Public Enum ShapeStyles
+        Points = 0
+        Rectangle = 1
+        Circle = 2
+    End Enum
+
+    ''' <summary>
+    ''' Supported types of electronic signatures that can flow onto documents
+    ''' </summary>
+    Public Enum SignerTypes
+        [Employee] = 0
+        [ClientContact] = 1
+    End Enum
+
+    ''' <summary>
+    ''' This enumeration identifies the various types of sorting that can be
+    ''' applied to the selection of units within a group.
+    ''' </summary>
+    ''' <remarks>When displaying a list of units within a group, the sorting of
+    ''' data generally depends on the type of group.  This enumeration provides
+    ''' the different choices that can be employed for sorting.</remarks>
+    Public Enum SortByTypes
+        ''' <summary>
+        ''' None is 3, so an uninitialised SortByTypes value reads as UnitAddress.
+        ''' </summary>
+        UnitAddress
+        LotNumber
+        OwnerLastName
+        None
+        StartDate
+        MailingAddress
+    End Enum
+
+    Public Enum StatementFrequencies
+        Monthly
+        Quarterly
+        SemiAnnual
+        Annual
+    End Enum
+
+    ''' <summary>
+    ''' This enumeration identifies the various tasks that can be
+    ''' run off of the system.
+    ''' </summary>
+    Public Enum TaskTypes
+        ''' <summary>
+        ''' Every task takes an implicit value from its position, so new tasks belong at the end.
+        ''' </summary>
+        SoftwareUpdate = 0
+        TEST1 'NOT SURE HOW TO USE
+        CurrentVersion
+        ServerVersion
+        CompanyID1
+        GenerateValidationFiles
+        GenerateACHFiles
+        AutoApplicationOfPayments
+        GeneratePositivePayOutput
+        AutoReconciliationFile
+        GenerateCouponQueueFiles
+        RunDocumentArchiveFunction
+        RetrieveBankStatements
+        RunAutoFinesProcess
+        RunAutomatedTasks
+        AutomatedBankingIntegration
+        GenerateDataVaultAutomatedValidations
+        DataVaultAccountRequestUpdate
+        RequestChargebacks
+    End Enum
+
+    Public Enum TaxFormOutputTypes
+        Form1099 = 0
+        Form1096 = 1
+    End Enum
+
+    Public Enum TemplateRecipientTypes
+        Contact
+        Vendor
+    End Enum
+
+    Public Enum TemplateUsageTypes
+        Violation
+        WorkOrder
+        Delinquency
+        Miscellaneous
+        Architectural
+        MaintenanceCompany
+        EscrowDocuments
+        ReportCoverSheet
+    End Enum
+
+    Public Enum Ten99Types
+        NonEmployee = 0
+        Rents = 1
+        OtherIncome = 2
+        GrossProceeds = 3
+    End Enum
+
+    Public Enum ToggleStates
+        None
+        Monitored
+        ServiceRequest
+        Open
+        PastDue
+        All
+    End Enum
+
+
+    Public Enum TransactionAccountSubTypes
+        Dues = 0
+        Deposit = 1
+        Fine = 2
+    End Enum
+
+    ''' <summary>
+    ''' These are the different ways a user can decide to change or view a user account, regardless of module.
+    ''' </summary>
+    Public Enum TransactionAccountTypes
+        AR
+        AP
+        Other
+    End Enum
+
+    Public Enum TransactionSources
+        ManualEntry = 0
+        BatchEntry = 1
+        BatchBillingRecordEntry = 2
+        ImportBatchBillingRecordEntry = 3
+        DepositEntry = 4
+        iColligoImport = 5
+        RentalTransferTransaction = 6
+        AutoFines = 7
+        RentalAPCharge = 8
+        CorporateAccounting = 9
+    End Enum
+
+
+    Public Enum TransactionTypes
+        Deposit
+        Debit
+        Receipt
+        Check
+        Transfer
+    End Enum
+
+    Public Enum UserSettingTypes
+        BillingPreviewHideDivisions = 0
+        MasterKnowledgeBaseShowInactive
+    End Enum
+
+    ''' <summary>
+    ''' This enumeration identifies what type of user is being considered when looking for email addresses.
+    ''' </summary>
+    ''' <remarks>Email addresses for Employees are found in a different table
+    ''' than those of contacts and vendors.</remarks>
+    Public Enum UserTypes
+        Employee
+        Contact
+        Vendor
+        ClientContact
+    End Enum
+
+    Public Enum ViolationActionReferenceTypes
+        None
+        Fine
+        Hearing
+    End Enum
+
+    ''' <summary>
+    ''' These values should be used for the numeric actions contained within the VIOLATIONS_LISTING.
+    ''' </summary>
+    Public Enum ViolationActions
+        ''' <summary>
+        ''' Per the summary, these numbers are stored in VIOLATIONS_LISTING and follow declaration
+        ''' order, so only append new actions. Created through Deleted (0 to 9) line up with
+        ''' DelinquencyActions, where ResetDelinquencyProcess takes the place of
+        ''' ResetNotificationProcess. At 10 the two enums differ: LetterHeldForDelinquency here,
+        ''' ReadyToSendStatement there.
+        ''' </summary>
+        Created = 0
+        ChangedStatus
+        ReadyToSendLetter
+        PrintedLetter
+        Fined
+        ChangedDeadline
+        SetHearing
+        ResetNotificationProcess
+        ReprintedLetter
+        Deleted
+        LetterHeldForDelinquency
+    End Enum
+
+    ''' <summary>
+    ''' These are the codes that are necessary to specify certain actions within the Caliber legal system.  This enumeration list
+    ''' is needed by the VIOLATIONS_ACT_STATUS to pick out the specific categories of histories for violations.
+    ''' </summary>
+    Public Enum ViolationBitmasks
+        ''' <summary>
+        ''' The same rule holds as for MaintenanceBitmasks. A cast from ViolationStatuses turns
+        ''' Closed (1) into Open and Monitored (2) into PastDue. Combined values such as 3 have no
+        ''' name of their own.
+        ''' </summary>
+        Open = 1
+        PastDue = 2
+        Closed = 4
+        Monitored = 8
+    End Enum
+
+
+    Public Enum ViolationStatuses
+        Open = 0
+        Closed = 1
+        Monitored = 2
+    End Enum
+
+
+    ''' <summary>
+    ''' These specify the ways that actions can be recorded for individual vendors.
+    ''' </summary>
+    Public Enum WorkFlowActionTypes
+        ''' <summary>
+        ''' Each Cleared member is exactly 10 above the action it clears. For example,
+        ''' InvoiceReceived 1 pairs with InvoiceReceivedCleared 11, and InvoiceRejected 10 with
+        ''' InvoiceRejectedCleared 20. InvoiceCreated has no Cleared counterpart.
+        ''' </summary>
+        InvoiceCreated = 0
+        InvoiceReceived = 1
+        InvoiceValidated = 2
+        InvoiceOnHold = 3
+        InvoicePostedToGL = 4
+        InvoiceAPApproved = 5
+        InvoiceMgrApproved = 6
+        InvoiceBoardApproved = 7
+        InvoiceReadyToPay = 8
+        InvoicePaid = 9
+        InvoiceRejected = 10
+        InvoiceReceivedCleared = 11
+        InvoiceValidatedCleared = 12
+        InvoiceOnHoldCleared = 13
+        InvoicePostedToGLCleared = 14
+        InvoiceAPApprovedCleared = 15
+        InvoiceMgrApprovedCleared = 16
+        InvoiceBoardApprovedCleared = 17
+        InvoiceReadyToPayCleared = 18
+        InvoicePaidCleared = 19
+        InvoiceRejectedCleared = 20
+        InvoiceLineItemRemoved = 21
+        VendorInsuranceOverride = 22
+        ReclassExpenseItem = 23
+        InvoiceSaved = 24
+    End Enum
+
+    Public Enum WorkFlowItemTypes
+        Invoice
+        InvoiceItem
+    End Enum
+
+    ''' <summary>
+    ''' Corresponds to the Caliber_Web project
+    ''' </summary>
+    Public Enum AccountNumberSettings
+        ''' <summary>
+        ''' Global is 0, so an uninitialised setting falls back to it.
+        ''' </summary>
+        [Global] ' default based on setting in the base property
+        AutoWithClientCodePrefix
+        AutoWithGroupCodePrefix
+        AutoWithNoPrefix
+        Manual
+    End Enum
+
+#Region " Delinquency constants "
+
+    Public Enum AlertParameterTypes
+        [Integer]
+        [Decimal]
+        [String]
+        [Bit]
+    End Enum
+
+#End Region
+
+End Class

@@ -1,0 +1,9 @@
+namespace Abstracts.AP.Payments
+{
+    /// <summary>
+    /// A base class with no members.
+    /// </summary>
+    public abstract class CheckImagePayeeABS
+    {
+    }
+}

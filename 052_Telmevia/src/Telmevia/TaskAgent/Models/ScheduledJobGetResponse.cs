@@ -1,0 +1,10 @@
+namespace Telmevia.TaskAgent.Models
+{
+    /// <summary>
+    /// API response carrying one scheduled job.
+    /// </summary>
+    public class ScheduledJobGetResponse : ApiResponse
+    {
+        public ScheduledJob ScheduledJob { get; set; }
+    }
+}

@@ -1,0 +1,17 @@
+namespace Telmevia.TaskAgent.Models
+{
+    /// <summary>
+    /// Schedule categories derived from which cron fields hold plain numbers.
+    /// </summary>
+    public enum TaskIntervals
+    {
+        Custom,
+        Hourly,
+        Daily,
+        Weekly,
+        Monthly,
+        Quarterly,
+        Annually,
+        OnDemand
+    }
+}

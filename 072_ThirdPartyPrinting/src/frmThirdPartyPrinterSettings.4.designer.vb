@@ -1,0 +1,64 @@
+Partial Class frmThirdPartyPrinterSettings
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents txtPPOtherName2 As ControlsLib.DJTextBox
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents lblPPAddr1 As System.Windows.Forms.Label
+    Friend WithEvents txtLSOtherAddr2 As ControlsLib.DJTextBox
+    Friend WithEvents txtPPOtherAddr2 As ControlsLib.DJTextBox
+    Friend WithEvents txtLSOtherAddr1 As ControlsLib.DJTextBox
+    Friend WithEvents txtPPOtherAddr1 As ControlsLib.DJTextBox
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents lblPPAddr2 As System.Windows.Forms.Label
+    Friend WithEvents rLSOtherAddress As System.Windows.Forms.RadioButton
+    Friend WithEvents rPPOtherAddress As System.Windows.Forms.RadioButton
+    Friend WithEvents rHMOtherAddress As System.Windows.Forms.RadioButton
+    Friend WithEvents rBACOtherAddress As System.Windows.Forms.RadioButton
+    Friend WithEvents rLSManagementCoAddress As System.Windows.Forms.RadioButton
+    Friend WithEvents rPPManagementCoAddress As System.Windows.Forms.RadioButton
+    Friend WithEvents rHMManagementCoAddress As System.Windows.Forms.RadioButton
+    Friend WithEvents rBACManagementCoAddress As System.Windows.Forms.RadioButton
+    Friend WithEvents pnlOptimalOutsource As System.Windows.Forms.Panel
+    Friend WithEvents TabControl4 As DevExpress.XtraTab.XtraTabControl
+    Friend WithEvents TabPage5 As ControlsLib.DJTabPage
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents txtOOUsername As ControlsLib.DJTextBox
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents txtOOPassword As ControlsLib.DJTextBox
+    Friend WithEvents TabPage6 As ControlsLib.DJTabPage
+    Friend WithEvents rOOClientNameMgmtCoAddress As System.Windows.Forms.RadioButton
+    Friend WithEvents rOOClientBillingAddress As System.Windows.Forms.RadioButton
+    Friend WithEvents rOOClientOfficialAddress As System.Windows.Forms.RadioButton
+    Friend WithEvents pnlOOOtherAddress As System.Windows.Forms.Panel
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents txtOOOtherAddressLine1 As ControlsLib.DJTextBox
+    Friend WithEvents txtBACOtherAddressLine1 As ControlsLib.DJTextBox
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents txtOOOtherAddressLine2 As ControlsLib.DJTextBox
+    Friend WithEvents txtBACOtherAddressLine2 As ControlsLib.DJTextBox
+    Friend WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents txtOOOtherAddressLine4 As ControlsLib.DJTextBox
+    Friend WithEvents txtBACOtherAddressLine4 As ControlsLib.DJTextBox
+    Friend WithEvents txtOOOtherAddressLine3 As ControlsLib.DJTextBox
+    Friend WithEvents txtBACOtherAddressLine3 As ControlsLib.DJTextBox
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Friend WithEvents rOOOtherAddress As System.Windows.Forms.RadioButton
+    Friend WithEvents rOOManagementCoAddress As System.Windows.Forms.RadioButton
+    Friend WithEvents pbPrinterInfo As System.Windows.Forms.PictureBox
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents pnlMiscellaneous As System.Windows.Forms.Panel
+    Friend WithEvents btnMiscellaneousOptions As ControlsLib.DJButton
+    Friend WithEvents cboMiscellaneousProviders As ControlsLib.BMComboBox
+    Friend WithEvents chkMiscellaneous As ControlsLib.TGCheckBox
+    Friend WithEvents pnlStatements As System.Windows.Forms.Panel
+    Friend WithEvents btnStatementsOptions As ControlsLib.DJButton
+    Friend WithEvents cboStatementsProviders As ControlsLib.BMComboBox
+    Friend WithEvents chkStatements As ControlsLib.TGCheckBox
+    Friend WithEvents pnlCoupons As System.Windows.Forms.Panel
+    Friend WithEvents btnCouponOptions As ControlsLib.DJButton
+    Friend WithEvents cboCouponProviders As ControlsLib.BMComboBox
+    Friend WithEvents chkCoupons As ControlsLib.TGCheckBox
+    Friend WithEvents pnlDelinquency As System.Windows.Forms.Panel
+    Friend WithEvents btnDelinquencyOptions As ControlsLib.DJButton
+
+End Class

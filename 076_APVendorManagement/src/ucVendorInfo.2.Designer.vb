@@ -1,0 +1,54 @@
+Partial Class ucVendorInfo
+    Inherits DevExpress.XtraEditors.XtraUserControl
+
+    Friend WithEvents btnSave As ControlsLib.DJButton
+    Friend WithEvents btnClose As ControlsLib.DJButton
+    Friend WithEvents pnlRating As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents btnViewPrimaryContact As ControlsLib.DJButton
+    Friend WithEvents lblPrimaryContact As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents txtEmail As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents txtWebsite As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents txtFax As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents txtPhone As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents txtCounty As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents txtAddress1 As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents txtCountry As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents txtAddress2 As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents txtZip As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents txtCity As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents txtState As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents clstActivityTypes As ControlsLib.TGCheckedListBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents txtEIN As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents txtVendorName As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents lblVendorName As System.Windows.Forms.Label
+    Friend WithEvents cmnuActivityTypes As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents AddNewActivityTypeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditActivityTypeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeleteActivityTypeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuAssign As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents AssignToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UnAssignToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DoNotAllowToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents pnlMain As System.Windows.Forms.Panel
+    Friend WithEvents cmnuNotes As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents AddNewNoteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditNoteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

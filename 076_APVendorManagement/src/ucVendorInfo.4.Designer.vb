@@ -1,0 +1,52 @@
+Partial Class ucVendorInfo
+    Inherits DevExpress.XtraEditors.XtraUserControl
+
+    Friend WithEvents txtRemitState As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents txtRemitCity As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents txtRemitZip As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents txtRemitAddress2 As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents txtRemitCountry As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Friend WithEvents txtRemitAddress1 As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents pnlRemitAddress As System.Windows.Forms.Panel
+    Friend WithEvents chkSameAsLocation As ControlsLib.TGCheckBox
+    Friend WithEvents txtVendorCode As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents Label40 As System.Windows.Forms.Label
+    Friend WithEvents cmnuInsurance As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents AddPolicyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditPolicyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeletePolicyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents Panel5 As System.Windows.Forms.Panel
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents cd1 As System.Windows.Forms.ColorDialog
+    Friend WithEvents txtVendorDBA As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents Label41 As System.Windows.Forms.Label
+    Friend WithEvents uDocs As CaliberDocuments.ucDocuments
+    Friend WithEvents imgCheckboxes As System.Windows.Forms.ImageList
+    Friend WithEvents DataGridViewCheckBoxColumn1 As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents DataGridViewCheckBoxColumn2 As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents chkCombinePayments As ControlsLib.TGCheckBox
+    Friend WithEvents Panel7 As System.Windows.Forms.Panel
+    Friend WithEvents lblVendorID As System.Windows.Forms.Label
+    Friend WithEvents pbEmail As System.Windows.Forms.PictureBox
+    Friend WithEvents ViewClearedCheckToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents txtACHBankName As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents Label42 As System.Windows.Forms.Label
+    Friend WithEvents chkACHActive As ControlsLib.TGCheckBox
+    Friend WithEvents txtACHAccountingNumber As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents Label43 As System.Windows.Forms.Label
+    Friend WithEvents txtACHRoutingNumber As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents Label44 As System.Windows.Forms.Label
+    Friend WithEvents pbWebsite As System.Windows.Forms.PictureBox
+    Friend WithEvents pbLinkedIn As System.Windows.Forms.PictureBox
+    Friend WithEvents pbTwitter As System.Windows.Forms.PictureBox
+    Friend WithEvents pbFacebook As System.Windows.Forms.PictureBox
+    Friend WithEvents Label47 As System.Windows.Forms.Label
+    Friend WithEvents txtLinkedIn As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents Label46 As System.Windows.Forms.Label
+    Friend WithEvents txtTwitter As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents Label45 As System.Windows.Forms.Label
+End Class

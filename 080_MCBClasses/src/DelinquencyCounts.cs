@@ -1,0 +1,47 @@
+#region Imports
+
+using System;
+using System.Data;
+
+#endregion
+
+namespace MCBClasses
+{
+    /// <summary>
+    /// Per-client owner and delinquency counts built from one report row.
+    /// </summary>
+    public class DelinquencyCounts
+    {
+        public DelinquencyCounts(DataRow dr)
+        {
+            ClientID = dr.FieldOrDefault<int>("ClientID");
+            ClientName = dr.FieldOrDefault<string>("ClientName");
+            OwnerCount = dr.FieldOrDefault<int>("CurrentOwnerCount");
+            DelinquentCount = dr.FieldOrDefault<int>("CurrentOwnersInDelinquencyCount");
+            // This must run after both counts are set, because it reads them.
+            SetPercentage();
+        }
+
+        public int ClientID { get; set; }
+        public string ClientName { get; set; }
+        public int OwnerCount{ get; set; }
+        public int DelinquentCount { get; set; }
+        public decimal DelinquentPercent { get; set; }
+
+        public void SetPercentage()
+        {
+            // When DelinquentCount is 0 the division throws, and the catch below reports 0
+            // percent.
+            try
+            {
+                // OwnerCount / DelinquentCount is integer division, so the fraction is dropped
+                // before the cast to decimal.
+                DelinquentPercent = (decimal)(OwnerCount / DelinquentCount) / 100;
+            }
+            catch (Exception)
+            {
+                DelinquentPercent = 0.0m;
+            }
+        }
+    }
+}

@@ -1,0 +1,175 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmStatusWithProgressBar
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmStatusWithProgressBar))
+        Me.Panel1 = New DevExpress.XtraEditors.PanelControl()
+        Me.lblMessage = New DevExpress.XtraEditors.LabelControl()
+        Me.Panel2 = New DevExpress.XtraEditors.PanelControl()
+        Me.pnlClose = New DevExpress.XtraEditors.PanelControl()
+        Me.PictureBox1 = New System.Windows.Forms.PictureBox()
+        Me.pnlProgressBar = New DevExpress.XtraEditors.PanelControl()
+        Me.pb = New DevExpress.XtraEditors.ProgressBarControl()
+        Me.btnCancel = New ControlsLib.DJButton()
+        CType(Me.Panel1,System.ComponentModel.ISupportInitialize).BeginInit
+        Me.Panel1.SuspendLayout
+        CType(Me.Panel2,System.ComponentModel.ISupportInitialize).BeginInit
+        Me.Panel2.SuspendLayout
+        CType(Me.pnlClose,System.ComponentModel.ISupportInitialize).BeginInit
+        CType(Me.PictureBox1,System.ComponentModel.ISupportInitialize).BeginInit
+        CType(Me.pnlProgressBar,System.ComponentModel.ISupportInitialize).BeginInit
+        Me.pnlProgressBar.SuspendLayout
+        CType(Me.pb.Properties,System.ComponentModel.ISupportInitialize).BeginInit
+        CType(Me.btnCancel,System.ComponentModel.ISupportInitialize).BeginInit
+        Me.SuspendLayout
+        '
+        'Panel1
+        '
+        Me.Panel1.Appearance.BackColor = System.Drawing.Color.Transparent
+        Me.Panel1.Appearance.Options.UseBackColor = true
+        Me.Panel1.BorderStyle = DevExpress.XtraEditors.Controls.BorderStyles.Simple
+        Me.Panel1.Controls.Add(Me.lblMessage)
+        Me.Panel1.Controls.Add(Me.Panel2)
+        Me.Panel1.Controls.Add(Me.pnlProgressBar)
+        Me.Panel1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Panel1.Location = New System.Drawing.Point(0, 0)
+        Me.Panel1.Name = "Panel1"
+        Me.Panel1.Size = New System.Drawing.Size(308, 90)
+        Me.Panel1.TabIndex = 1
+        '
+        'lblMessage
+        '
+        Me.lblMessage.Appearance.ForeColor = System.Drawing.Color.Black
+        Me.lblMessage.AutoSizeMode = DevExpress.XtraEditors.LabelAutoSizeMode.Horizontal
+        Me.lblMessage.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.lblMessage.Location = New System.Drawing.Point(66, 2)
+        Me.lblMessage.Name = "lblMessage"
+        Me.lblMessage.Padding = New System.Windows.Forms.Padding(2)
+        Me.lblMessage.Size = New System.Drawing.Size(240, 63)
+        Me.lblMessage.TabIndex = 2
+        Me.lblMessage.Text = "lblMessage"
+        '
+        'Panel2
+        '
+        Me.Panel2.BorderStyle = DevExpress.XtraEditors.Controls.BorderStyles.NoBorder
+        Me.Panel2.Controls.Add(Me.pnlClose)
+        Me.Panel2.Controls.Add(Me.PictureBox1)
+        Me.Panel2.Dock = System.Windows.Forms.DockStyle.Left
+        Me.Panel2.Location = New System.Drawing.Point(2, 2)
+        Me.Panel2.Name = "Panel2"
+        Me.Panel2.Size = New System.Drawing.Size(64, 63)
+        Me.Panel2.TabIndex = 1
+        '
+        'pnlClose
+        '
+        Me.pnlClose.BorderStyle = DevExpress.XtraEditors.Controls.BorderStyles.NoBorder
+        Me.pnlClose.Location = New System.Drawing.Point(0, 0)
+        Me.pnlClose.Name = "pnlClose"
+        Me.pnlClose.Size = New System.Drawing.Size(16, 16)
+        Me.pnlClose.TabIndex = 1
+        '
+        'PictureBox1
+        '
+        Me.PictureBox1.Image = CType(resources.GetObject("PictureBox1.Image"),System.Drawing.Image)
+        Me.PictureBox1.Location = New System.Drawing.Point(16, 16)
+        Me.PictureBox1.Name = "PictureBox1"
+        Me.PictureBox1.Size = New System.Drawing.Size(32, 32)
+        Me.PictureBox1.SizeMode = System.Windows.Forms.PictureBoxSizeMode.AutoSize
+        Me.PictureBox1.TabIndex = 0
+        Me.PictureBox1.TabStop = false
+        '
+        'pnlProgressBar
+        '
+        Me.pnlProgressBar.BorderStyle = DevExpress.XtraEditors.Controls.BorderStyles.NoBorder
+        Me.pnlProgressBar.Controls.Add(Me.pb)
+        Me.pnlProgressBar.Controls.Add(Me.btnCancel)
+        Me.pnlProgressBar.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.pnlProgressBar.Location = New System.Drawing.Point(2, 65)
+        Me.pnlProgressBar.Name = "pnlProgressBar"
+        Me.pnlProgressBar.Size = New System.Drawing.Size(304, 23)
+        Me.pnlProgressBar.TabIndex = 5
+        '
+        'pb
+        '
+        Me.pb.Location = New System.Drawing.Point(5, 5)
+        Me.pb.Name = "pb"
+        Me.pb.Size = New System.Drawing.Size(249, 13)
+        Me.pb.TabIndex = 4
+        '
+        'btnCancel
+        '
+        Me.btnCancel.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right),System.Windows.Forms.AnchorStyles)
+        Me.btnCancel.Appearance.Font = New System.Drawing.Font("Segoe UI", 6!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0,Byte))
+        Me.btnCancel.Appearance.Options.UseFont = true
+        Me.btnCancel.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnCancel.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.btnCancel.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnCancel.ImageKey = ""
+        Me.btnCancel.ImageLocation = DevExpress.XtraEditors.ImageLocation.MiddleLeft
+        Me.btnCancel.Location = New System.Drawing.Point(258, 3)
+        Me.btnCancel.Name = "btnCancel"
+        Me.btnCancel.Size = New System.Drawing.Size(44, 17)
+        Me.btnCancel.TabIndex = 3
+        Me.btnCancel.Text = "CANCEL"
+        Me.btnCancel.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnCancel.TextAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnCancel.TextImageRelation = System.Windows.Forms.TextImageRelation.Overlay
+        Me.btnCancel.UseVisualStyleBackColor = false
+        '
+        'frmStatusWithProgressBar
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6!, 13!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(308, 90)
+        Me.ControlBox = false
+        Me.Controls.Add(Me.Panel1)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
+        Me.Icon = CType(resources.GetObject("$this.Icon"),System.Drawing.Icon)
+        Me.MaximizeBox = false
+        Me.MinimizeBox = false
+        Me.Name = "frmStatusWithProgressBar"
+        Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Hide
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        CType(Me.Panel1,System.ComponentModel.ISupportInitialize).EndInit
+        Me.Panel1.ResumeLayout(false)
+        CType(Me.Panel2,System.ComponentModel.ISupportInitialize).EndInit
+        Me.Panel2.ResumeLayout(false)
+        Me.Panel2.PerformLayout
+        CType(Me.pnlClose,System.ComponentModel.ISupportInitialize).EndInit
+        CType(Me.PictureBox1,System.ComponentModel.ISupportInitialize).EndInit
+        CType(Me.pnlProgressBar,System.ComponentModel.ISupportInitialize).EndInit
+        Me.pnlProgressBar.ResumeLayout(false)
+        CType(Me.pb.Properties,System.ComponentModel.ISupportInitialize).EndInit
+        CType(Me.btnCancel,System.ComponentModel.ISupportInitialize).EndInit
+        Me.ResumeLayout(false)
+
+End Sub
+    Friend WithEvents PictureBox1 As PictureBox
+    Friend WithEvents Panel1 As DevExpress.XtraEditors.PanelControl
+    Public WithEvents lblMessage As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents Panel2 As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents btnCancel As ControlsLib.DJButton
+    Friend WithEvents pnlClose As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents pnlProgressBar As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents pb As DevExpress.XtraEditors.ProgressBarControl
+End Class

@@ -1,0 +1,20 @@
+namespace EmailLibrary.Classes
+{
+    /// <summary>
+    /// Pairs a field code with the value that replaces it.
+    /// </summary>
+    public class FieldCodeHelper
+    {
+        public string FieldCode { get; set; }
+        public string Value { get; set; }
+
+        public FieldCodeHelper()
+        {
+        }
+        public FieldCodeHelper(string fieldCode, string value)
+        {
+            this.FieldCode = fieldCode;
+            this.Value = value;
+        }
+    }
+}

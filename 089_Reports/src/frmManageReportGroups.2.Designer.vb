@@ -1,0 +1,56 @@
+Partial Class frmManageReportGroups
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents cmbGroups As ControlsLib.BMComboBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents llAdd As ControlsLib.DJLinkLabel
+    Friend WithEvents llDelete As ControlsLib.DJLinkLabel
+    Friend WithEvents llEdit As ControlsLib.DJLinkLabel
+    Friend WithEvents btnSave As ControlsLib.DJButton
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents btnClose As ControlsLib.DJButton
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents btnAdd As ControlsLib.DJButton
+    Friend WithEvents btnRemove As ControlsLib.DJButton
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents btnDown As ControlsLib.DJButton
+    Friend WithEvents btnUp As ControlsLib.DJButton
+    Friend WithEvents colReport As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colConfigured As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents colConfigure As System.Windows.Forms.DataGridViewImageColumn
+    Friend WithEvents colLandscape As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents colSelDesc As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colFill As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn1 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colDesc As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents cmbCoverSheet As ControlsLib.BMComboBox
+    Friend WithEvents DataGridViewTextBoxColumn3 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn4 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewCheckBoxColumn1 As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents DataGridViewCheckBoxColumn2 As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn5 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn6 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents chkPostToWeb As ControlsLib.TGCheckBox
+    Friend WithEvents pnlFolder As System.Windows.Forms.Panel
+    Friend WithEvents btnFolder As ControlsLib.DJButton
+    Friend WithEvents txtFolder As ControlsLib.DJTextBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents pnlWeb As System.Windows.Forms.Panel
+    Friend WithEvents pnlEmail As System.Windows.Forms.Panel
+    Friend WithEvents chkSendEmail As ControlsLib.TGCheckBox
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents btnEmail As ControlsLib.DJButton
+    Friend WithEvents txtEmailAddresses As ControlsLib.DJTextBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents pbHelpPostToWeb As System.Windows.Forms.PictureBox
+    Friend WithEvents pbHelpSendEmail As System.Windows.Forms.PictureBox
+    Friend WithEvents chkResale As ControlsLib.TGCheckBox
+    Friend WithEvents dgSelectedReports As ControlsLib.DJWindowsDataGridView
+    Friend WithEvents dgAllReports As ControlsLib.DJWindowsDataGridView
+    Friend WithEvents cmSelected As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents cmSelectedChangeDisplayName As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DataGridViewImageColumn1 As System.Windows.Forms.DataGridViewImageColumn
+End Class

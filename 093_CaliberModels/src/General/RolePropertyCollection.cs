@@ -1,0 +1,11 @@
+using Abstracts.General;
+
+namespace Caliber.Models.General
+{
+    /// <summary>
+    /// Object that represents a collection role property objects and its associated actions
+    /// </summary>
+    public class RolePropertyCollection : RolePropertiesCollectionABS
+    {
+    }
+}
