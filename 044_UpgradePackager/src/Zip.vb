@@ -110,7 +110,7 @@ Public Class Zip
       fi = File.OpenRead(SourceFileName)
       ' The output name is the source path with ".bz" appended.
       OutFileInfo = File.Create(SourceFileName & ".bz")
-      BZip2.Compress(fi, OutFileInfo, 4026)
+      BZip2.Compress(fi, OutFileInfo, True, 4026)
       fi.Close()
     Catch ex As Exception
       erMsg = ex.Message
@@ -128,7 +128,7 @@ Public Class Zip
       ' The output goes to the source's directory, named from DestFileName minus its last
       ' extension: "x.txt.bz" gives "x.txt".
       outFileInfo = File.Create(Path.GetDirectoryName(SourceFileName) & "\" & Path.GetFileNameWithoutExtension(DestFileName))
-      BZip2.Decompress(fi, outFileInfo)
+      BZip2.Decompress(fi, outFileInfo, True)
       fi.Close()
       outFileInfo.Close()
       fi.Dispose()
