@@ -1,11 +1,10 @@
 using Abstracts;
 using Abstracts.AP;
-using Abstracts.AP.Approval;
 using Abstracts.AP.Payments;
 using APUtilities;
 using APBusiness.Functions;
 using APStatic.Enums;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using System;
 using System.Data;
 using System.Runtime.Serialization.Formatters.Binary;

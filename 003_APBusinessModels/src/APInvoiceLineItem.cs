@@ -1,7 +1,7 @@
 using Abstracts.AP;
 using Abstracts.AR;
 using GLEmtpyClasses;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using APBusiness.Functions;
 using System;
 using System.Data;

@@ -1,6 +1,5 @@
-using Abstracts.ABS;
 using Abstracts.AP;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using System;
 using System.IO;
 using System.Runtime.Serialization.Formatters.Binary;

@@ -1,6 +1,5 @@
 using Abstracts.AP;
 using Abstracts.General;
-using AlmeVo.SQLFactory;
 using System.Collections.Generic;
 using System.Data;
 

@@ -1,5 +1,5 @@
 using Abstracts.AP;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using System;
 using System.Data;
 

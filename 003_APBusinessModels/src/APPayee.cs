@@ -1,6 +1,6 @@
 using Abstracts.AP;
 using Caliber.Models;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using System;
 using System.Data;
 using System.IO;

@@ -1,5 +1,4 @@
 using Abstracts.AP;
-using AlmeVo.Models;
 using System;
 using System.IO;
 

@@ -109,6 +109,8 @@ namespace EmailFactory
                 set { mPassword = value; }
             }
             private string mSMTPServer;
+            private string mPortNumber, mUserName, mPassword;
+            private bool mSSL, mRequiresAuth;
 
             public string SMTPServer
             {

@@ -22,7 +22,11 @@ namespace TALBERO.DataVault.Form
         Yes = 1,
         No,
         Conditional,
-        Future
+        Future,
+        // The names the form parts use for the same rules.
+        REQUIRED_ALWAYS = Yes,
+        OPTIONAL = No,
+        REQUIRED_EXISTING_CUSTOMER = Conditional
     }
 
     public static class FormHelper

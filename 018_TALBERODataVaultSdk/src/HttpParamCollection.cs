@@ -6,7 +6,7 @@ namespace TALBERO.DataVault.Sdk
     /// <summary>
     /// Keeps parameters in insertion order and allows duplicate names.
     /// </summary>
-    public class HttpParamCollection
+    public class HttpParamCollection : IEnumerable<HttpParam>
     {
         public HttpParamCollection()
         {
@@ -20,6 +20,10 @@ namespace TALBERO.DataVault.Sdk
         {
             HttpParams.Add( new HttpParam { Name = name, Value = value });
         }
+
+        // Enumerable so that the resources can fill it with a collection initializer.
+        public IEnumerator<HttpParam> GetEnumerator() => HttpParams.GetEnumerator();
+        System.Collections.IEnumerator System.Collections.IEnumerable.GetEnumerator() => GetEnumerator();
 
     }
 }

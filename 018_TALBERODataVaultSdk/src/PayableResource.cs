@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using System.Xml.Serialization;
-using TALBERO.DataVault.Form.ApiClients;
 
 namespace TALBERO.DataVault.Sdk
 {

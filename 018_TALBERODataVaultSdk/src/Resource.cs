@@ -44,7 +44,7 @@ namespace TALBERO.DataVault.Sdk
         /// Copies status and error fields from the query into a list result. HasData is set only
         /// when at least one item came back, so an empty list leaves Data unset and HasData false.
         /// </summary>
-        internal ResourceListResult<TResourceType> GetListResult<TResourceType>(string path, string parameters) where TResourceType : ResourceType
+        internal ResourceListResult<TResourceType> GetListResult<TResourceType>(string path, string parameters = null) where TResourceType : ResourceType
 		{
 			ResourceListResult<TResourceType> result = new ResourceListResult<TResourceType>();
             string action = this.apiBaseAction + path;
@@ -73,7 +73,7 @@ namespace TALBERO.DataVault.Sdk
             return result;
 		}
 
-		internal async Task<ResourceListResult<TResourceType>> GetListResultAsync<TResourceType>(string path, string parameters) where TResourceType : ResourceType
+		internal async Task<ResourceListResult<TResourceType>> GetListResultAsync<TResourceType>(string path, string parameters = null) where TResourceType : ResourceType
 		{
 			ResourceListResult<TResourceType> result = new ResourceListResult<TResourceType>();
 			string action = this.apiBaseAction + path;
@@ -102,7 +102,7 @@ namespace TALBERO.DataVault.Sdk
         /// Same as GetListResult, but only the first item is kept. Any further items the service
         /// returns are dropped.
         /// </summary>
-        internal ResourceItemResult<TResourceType> GetItemResult<TResourceType>(string path, string parameters) where TResourceType : ResourceType
+        internal ResourceItemResult<TResourceType> GetItemResult<TResourceType>(string path, string parameters = null) where TResourceType : ResourceType
         {
             ResourceItemResult<TResourceType> result = new ResourceItemResult<TResourceType>();
             string action = this.apiBaseAction + path;
@@ -127,7 +127,7 @@ namespace TALBERO.DataVault.Sdk
             return result;
         }
 
-        internal async Task<ResourceItemResult<TResourceType>> GetItemResultAsync<TResourceType>(string path, string parameters) where TResourceType : ResourceType
+        internal async Task<ResourceItemResult<TResourceType>> GetItemResultAsync<TResourceType>(string path, string parameters = null) where TResourceType : ResourceType
 		{
 			ResourceItemResult<TResourceType> result = new ResourceItemResult<TResourceType>();
 			string action = this.apiBaseAction + path;
@@ -206,7 +206,7 @@ namespace TALBERO.DataVault.Sdk
 			return result;
 		}
 
-		internal ResourceItemResult<TResourceType> PostItemResult<TResourceType>(string path, string parameters) where TResourceType : ResourceType
+		internal ResourceItemResult<TResourceType> PostItemResult<TResourceType>(string path, string parameters = null) where TResourceType : ResourceType
 		{
 			var result = new ResourceItemResult<TResourceType>();
 			string action = this.apiBaseAction + path;
@@ -231,7 +231,7 @@ namespace TALBERO.DataVault.Sdk
 			return result;
 		}
 
-		internal async Task<ResourceItemResult<TResourceType>> PostItemResultAsync<TResourceType>(string path, string parameters) where TResourceType : ResourceType
+		internal async Task<ResourceItemResult<TResourceType>> PostItemResultAsync<TResourceType>(string path, string parameters = null) where TResourceType : ResourceType
 		{
 			var result = new ResourceItemResult<TResourceType>();
 			string action = this.apiBaseAction + path;

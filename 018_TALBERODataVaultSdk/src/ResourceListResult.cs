@@ -37,15 +37,15 @@ namespace TALBERO.DataVault.Sdk {
                     case OutputFileType.CSV:
                         // The CSV and Tab paths always include a header row taken from the first
                         // item's properties.
-                        File.WriteAllText(fileName, Utils.ListToTextFile(Data, true, TextFileType.CSV));
+                        System.IO.File.WriteAllText(fileName, Utils.ListToTextFile(Data, true, TextFileType.CSV));
                         break;
                     case OutputFileType.Tab:
-                        File.WriteAllText(fileName, Utils.ListToTextFile(Data, true, TextFileType.Tab));
+                        System.IO.File.WriteAllText(fileName, Utils.ListToTextFile(Data, true, TextFileType.Tab));
                         break;
                     case OutputFileType.XML:
                         // Serialized with List<TResourceType> as the declared type, so the root
                         // element comes from that list type, not from the runtime item types.
-                        File.WriteAllText(fileName, Utils.ConvertObjectToXML<List<TResourceType>>(Data.ToList()));
+                        System.IO.File.WriteAllText(fileName, Utils.ConvertObjectToXML<List<TResourceType>>(Data.ToList()));
                         break;
                 }
 

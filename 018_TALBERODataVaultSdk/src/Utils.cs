@@ -52,7 +52,7 @@ namespace TALBERO.DataVault.Sdk
             return false;
         }
 
-        public static bool IsNotNullOrEmpty(object value)
+        public static bool IsNotNullOrEmpty(this object value)
         {
           if (IsNullOrEmpty(value))
             return false;
@@ -90,7 +90,7 @@ namespace TALBERO.DataVault.Sdk
             return double.TryParse(value.ToString(), out dblOut);
         }
 
-        public static string AsString(object stringIn)
+        public static string AsString(this object stringIn)
         {
             if (stringIn == null)
             {
@@ -106,7 +106,7 @@ namespace TALBERO.DataVault.Sdk
             }
         }
 
-        public static string AsStringNull(object stringIn)
+        public static string AsStringNull(this object stringIn)
         {
             if (stringIn == null)
             {
@@ -548,7 +548,7 @@ namespace TALBERO.DataVault.Sdk
             }
         }
 
-        public static SecureString StringToSecureString(string value)
+        public static SecureString StringToSecureString(this string value)
         {
             if (value == null) return null;
             SecureString secureString = new SecureString();

@@ -7,7 +7,7 @@ namespace BinarySerializer
         public bool Error { get; }
         public string Status { get; }
         public int Progress { get; }
-        public ProgressEventArgs(bool error, string status, int progress)
+        public ProgressEventArgs(bool error, string status, int progress = 0)
         {
             Error = error;
             Status = status;

@@ -128,7 +128,7 @@ namespace BinarySerializer
 
         public static MultiResultBinaryDataReader DeserializeMultipleResults(BinaryServerResponse response, int offset = 0)
         {
-            if (response.ContentType != BinaryContentType.Empty && response.ContentType != BinaryContentType.ParametersMultiResultDataReader)
+            if (response.ContentType != BinaryContentType.MultiResultDataReader && response.ContentType != BinaryContentType.ParametersMultiResultDataReader)
                 throw new Exception("Invalid content type for multiple datareader");
 
             List<BinaryDataReader> sqlData = new List<BinaryDataReader>();

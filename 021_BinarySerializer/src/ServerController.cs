@@ -7,7 +7,13 @@ namespace BinarySerializer
         SingleScalar,
         MultipleScalar,
         Parameters,
-        ParametersMultiResultDataReader            
+        ParametersMultiResultDataReader,
+        // The names the client reads, each joined to its value above.
+        MultipleResult = MultiResultDataReader,
+        Object = SingleScalar,
+        ArrayOfInt = MultipleScalar,
+        DataSet = Parameters,
+        JsonAndDatasetWithData = ParametersMultiResultDataReader
     }
 
     public enum ServerOperation

@@ -66,7 +66,7 @@ namespace Caliber.Exceptions
 						oBuilder.AppendFormat("\nDescription: {0}", record.Description);
 					}
 					oBuilder.AppendFormat("\nDebit: {0}", record.Debit);
-					oBuilder.Append("\nClientID: ");
+					oBuilder.AppendFormat("\nClientID: {0}", record.ClientID);
 					oBuilder.AppendFormat("\nAmount: {0}", record.Amount);
 					// A record without an account prints a placeholder, so building the message
 					// does not throw on it.

@@ -17,7 +17,7 @@ namespace Caliber.Exceptions
             }
         }
 
-        private List<string> _validationErrors;
+        private List<string> _validationErrors = new List<string>();
 
         public InvalidPaymentException(string message)
             : base(message)

@@ -400,7 +400,7 @@ Partial Public Class DJDataGridView
 
     Public Sub SetCellReadonly(dgr As DataGridViewRow, val As Boolean)
         Try
-            Dim ro As RowItemProperties = DirectCast(mSource(GetDataRowIndexFromDGR(dgr))(RowPropertiesColumn), RowItemProperties)
+            Dim ro As RowItemProperties = DirectCast(mSource.Rows(GetDataRowIndexFromDGR(dgr))(RowPropertiesColumn), RowItemProperties)
             ro.ReadOnlyCheckCell = val
         Catch ex As Exception
 
@@ -409,7 +409,7 @@ Partial Public Class DJDataGridView
 
     Public Function GetCellReadonly(dgr As DataGridViewRow) As Boolean
         Try
-            Dim ro As RowItemProperties = DirectCast(mSource(GetDataRowIndexFromDGR(dgr))(RowPropertiesColumn), RowItemProperties)
+            Dim ro As RowItemProperties = DirectCast(mSource.Rows(GetDataRowIndexFromDGR(dgr))(RowPropertiesColumn), RowItemProperties)
             Return ro.ReadOnlyCheckCell
         Catch ex As Exception
         End Try

@@ -354,7 +354,7 @@ Partial Public Class DJDataGridView
         'Recall just raises the public exposed events
         RaiseEvent SelectionChanged(Me, New EventArgs)
     End Sub
-    Private Sub DJDataGridView_Click(sender As Object, e As DXMouseEventArgs) Handles Me.Click
+    Private Sub DJDataGridView_Click(sender As Object, e As DXMouseEventArgs) Handles MyBase.Click
         Try
             ' Clicks outside a cell give a hit with no column. The exception is swallowed and no
             ' Click is raised.

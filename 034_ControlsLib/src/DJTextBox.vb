@@ -7,16 +7,16 @@ Imports DevExpress.Utils
 Public Class DJTextBox
     Inherits DevExpress.XtraEditors.TextEdit
 
-    Public Overrides Property BackColor As Drawing.Color
+    Public Overrides Property BackColor As Color
         Get
         End Get
-        Set(ByVal value As Drawing.Color)
+        Set(ByVal value As Color)
         End Set
     End Property
-    Public Overrides Property ForeColor As Drawing.Color
+    Public Overrides Property ForeColor As Color
         Get
         End Get
-        Set(ByVal value As Drawing.Color)
+        Set(ByVal value As Color)
         End Set
     End Property
     ''' <summary>

@@ -33,7 +33,7 @@ Partial Public Class DecimalTextBox
         If Not IsNumeric(e.KeyChar) Then
             ' Backspace and space return here, before the decimal-place check; space passes only
             ' while text is selected.
-            If e.KeyChar = ControlChars.Back OrElse (e.KeyChar = ControlChars.Space And MyBase.SelectionLength > 0) Then
+            If e.KeyChar = ControlChars.Back OrElse (e.KeyChar = " "c And MyBase.SelectionLength > 0) Then
                 Exit Sub
             ElseIf e.KeyChar = "."c Then
                 ' A point is accepted only if none exists yet or the selection it replaces holds

@@ -142,6 +142,7 @@ Public Class Enums
         Refund = 2
         Review = 3
         NewEntry = 4
+        AP = 5 ' an alert raised by the AP module
     End Enum
 
     Public Enum AddressTypes
@@ -336,6 +337,7 @@ Public Class Enums
     Public Enum AppliedPaymentSorting
         PostingCodeThenDate = 0
         DateThenPostingCode = 1
+        yOldestToNewest = DateThenPostingCode
     End Enum
 
     Public Enum ArcStepActions
@@ -545,6 +547,11 @@ Public Class Enums
         AR = 0
         AP = 1
         GL = 2
+        ' Other names the callers use for the same steps; AllTransactions has no step of its own.
+        AccountsReceivable = AR
+        AccountsPayable = AP
+        GeneralLedger = GL
+        AllTransactions = 3
     End Enum
 
     ''' <summary>
@@ -560,6 +567,51 @@ Public Class Enums
         BinaryService
         BinaryFirstThenWebService
         None
+        ' The names the data layer reads, each joined to its value (the connection form's list index).
+        WebService = WebServiceOnly
+        Web = WebServiceOnly
+        onlyWeb = WebServiceOnly
+        Automatic = WebServiceOnly
+        Direct = DirectOnly
+        DirectConnectionOnly = DirectOnly
+        DirectConnect = DirectOnly
+        Database = DirectOnly
+        onlyDirect = DirectOnly
+        DB = DirectOnly
+        DirectSQL = DirectOnly
+        BinaryPrimary = DirectOnly
+        DirectOrWebService = DirectFirstThenWebService
+        DirectWithFallbackToWS = DirectFirstThenWebService
+        DirectFirst = DirectFirstThenWebService
+        DatabaseThenWebservice = DirectFirstThenWebService
+        directThenWeb = DirectFirstThenWebService
+        DirectServiceBackup = DirectFirstThenWebService
+        DirectOrWeb = DirectFirstThenWebService
+        DBPrimary = DirectFirstThenWebService
+        DirectWS = DirectFirstThenWebService
+        FailOverToWS = DirectFirstThenWebService
+        DirectLog = DirectFirstThenWebService
+        BinaryFallback = DirectFirstThenWebService
+        Binary = BinaryService
+        BinaryServiceOnly = BinaryService
+        onlyBinary = BinaryService
+        BinaryOnly = BinaryService
+        WebBin = BinaryService
+        BinaryServiceWFailOver = BinaryService
+        Remote = BinaryService
+        BinaryServiceOrWebService = BinaryFirstThenWebService
+        BinaryWithFallbackToWS = BinaryFirstThenWebService
+        BinaryFirst = BinaryFirstThenWebService
+        BinaryThenWebService = BinaryFirstThenWebService
+        binaryThenWeb = BinaryFirstThenWebService
+        BinaryServiceBackup = BinaryFirstThenWebService
+        DirectOrBinary = BinaryFirstThenWebService
+        BinaryServicePrimary = BinaryFirstThenWebService
+        WebBinWS = BinaryFirstThenWebService
+        BinaryServiceWFailOverToWS = BinaryFirstThenWebService
+        BinaryLog = BinaryFirstThenWebService
+        RemoteFallback = BinaryFirstThenWebService
+        Cloud = None
     End Enum
 
     ''' <summary>
@@ -575,6 +627,11 @@ Public Class Enums
         C = 2
         X = 3
         F = 4
+        MailToBillToAddress = B
+        MailToBillingAddress = M
+        MailToClientAddress = C
+        MailBillToClientCC = X
+        FaxToClientAddress = F
     End Enum
 
     ''' <summary>
@@ -663,6 +720,12 @@ Public Class Enums
         ASP_Express = 2
         Enterprise_Full = 3
         Enterprise_Express = 4
+        ' The names the data layer reads: hosted (CB) and on-premise editions, full and Express.
+        Unknown = Invalid
+        CaliberCB = ASP_Full
+        CaliberExpressCB = ASP_Express
+        CaliberOnPremise = Enterprise_Full
+        CaliberExpressOnPremise = Enterprise_Express
     End Enum
 
     ''' <summary>
@@ -709,6 +772,9 @@ Public Class Enums
         LastYear = 10
         Since = 11
         Between = 12
+        AllDates = All
+        AllFuture = Since
+        AllSpecified = Between
     End Enum
 
 
@@ -944,6 +1010,7 @@ Public Class Enums
         AllHistory = 0
         CurrentYear = 1
         PastXMonths = 2
+        XMonths = PastXMonths
     End Enum
 
     ''' <summary>
@@ -1381,6 +1448,7 @@ Public Class Enums
         ChargebackNotice
         Document
         Other = 99
+        System ' made by the program itself (alerts), not by a user
     End Enum
 
 
@@ -1501,6 +1569,7 @@ Public Class Enums
         <Custom(PAYMENT_TYPE_AP_VALUE, "512")> Veltalix = -9
         <Description("Avid")>
         <Custom(PAYMENT_TYPE_AP_VALUE, "1024")> Avid = -10
+        FrontEndEDI = -11
     End Enum
 
     Public Enum PaymentValidationCodes
@@ -1837,6 +1906,21 @@ Public Class Enums
         CTAClientContactReport
         CTAClientInformationReport
         BoardPacketReport
+        ' Base types of older user-defined reports, which the report lists leave out.
+        AROldDetailWDParams
+        AROldAgingWDParams
+        AROldDetailByTAcctWDParams
+        AROldAgingOGSWDParams
+        AROldDetailWildCodes
+        GLRegisterWDParams
+        GLCheckRegisterWDParams
+        SCCheckRegisterWDParams
+        PrepaidByTAcctWDParams
+        ARTransReWDParams
+        BDCRbyCCIncludingCurrAdj
+        BDCRbyCCWDParams
+        ModArb
+        AROldAgingByPFTCWDParams
     End Enum
 
     Public Enum ReportsToolboxTypes
@@ -1893,6 +1977,22 @@ Public Class Enums
         ClickPay = 12
         Webster = 13
         CheckAlt = 14
+        ' Scan-line layouts that BuildOCRLine writes; which bank code above uses which is not recorded.
+        SolbenoRecreation = 15
+        Renmerex = 16
+        CorpComm = 17
+        MedComm = 18
+        CornerstoneCommercial = 19
+        ClassicResidential = 20
+        IXVARO = 21
+        ClassicRenremexNewAPT = 22
+        Renveza = 23
+        CorpCommLand = 24
+        ClassicRecreation = 25
+        BelsaFenIL = 26
+        BelsaFenIL2 = 27
+        ClassicNDTorrevik = 28
+        BeltatiaEntities = 29
     End Enum
 
     Public Enum ScheduleIntervals
@@ -2239,6 +2339,11 @@ Public Class Enums
         Contact
         Vendor
         ClientContact
+        ' The names the password change reads, in the same order.
+        None = Employee
+        OwnerEmployee = Contact
+        Tenant = Vendor
+        VendorContact = ClientContact
     End Enum
 
     Public Enum ViolationActionReferenceTypes

@@ -152,7 +152,7 @@ Public Class frm1099HomeReportOptions
         Dim erMsg As String = ""
 
         If Not CheckUncheckAllClients(Me.chkAllClients.Checked, erMsg) Then
-            MsgBox(erMsg, MsgBoxStyle.Exclamation, Globals.gBrandName)
+            MsgBox(erMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
         End If
     End Sub
 
@@ -160,13 +160,13 @@ Public Class frm1099HomeReportOptions
         Dim erMsg As String = ""
 
         If Not ValidateData(erMsg) Then
-            MsgBox(erMsg, MsgBoxStyle.Exclamation, Globals.gBrandName)
+            MsgBox(erMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
             ' Leaving DialogResult unset keeps the dialog open so the user can correct the choice.
             Return
         End If
 
         If Not GatherClientIDs(erMsg) Then
-            MsgBox(erMsg, MsgBoxStyle.Exclamation, Globals.gBrandName)
+            MsgBox(erMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
             Return
         End If
 

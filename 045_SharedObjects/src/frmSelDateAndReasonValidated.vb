@@ -118,7 +118,7 @@ Public Class frmSelDateAndReasonValidated
 
 
     Private Sub frmSelDateAndReason_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
-        Functions.PaintGradient(Me.ClientRectangle, e)
+        ThemeTools.Functions.PaintGradient(Me.ClientRectangle, e)
     End Sub
 
 

@@ -71,7 +71,7 @@ Public Class frmSelectTAcct
     End Sub
 
     Private Sub frmSelectTAcct_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
-        Functions.PaintGradient(Me.ClientRectangle, e)
+        ThemeTools.Functions.PaintGradient(Me.ClientRectangle, e)
     End Sub
 
     Private Sub Label2_Click(sender As Object, e As EventArgs)

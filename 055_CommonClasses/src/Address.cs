@@ -1,7 +1,7 @@
 using CaliberData;
 using AlmeVo;
 using SharedObjects;
-using SharedObjects.EventFactory;
+using EventFactory;
 using StaticObjects;
 using System;
 using System.Collections.Generic;

@@ -8,7 +8,7 @@ using System.Data.OleDb;
 using System.Linq;
 using CaliberData;
 using AlmeVo;
-using Encryption;
+using Encryption = BinarySerializer.Encryption;
 using ObjectStates = AlmeVo.Enums.ObjectStates;
 using ObjectTypes = AlmeVo.Enums.ObjectTypes;
 

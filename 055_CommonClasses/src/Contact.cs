@@ -1,5 +1,5 @@
 using CaliberData;
-using Encryption;
+using Encryption = BinarySerializer.Encryption;
 using AlmeVo;
 using System;
 using System.Collections;

@@ -5,7 +5,7 @@ using System.Data.SqlClient;
 using AlmeVo;
 using CaliberData;
 using System.Data.OleDb;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 
 namespace CommonClasses
 {

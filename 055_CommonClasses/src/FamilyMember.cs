@@ -4,7 +4,7 @@ using System.Data;
 using System.Linq;
 using AlmeVo;
 using System.Data.OleDb;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using CaliberData;
 using System.Windows.Forms;
 using System.Drawing;

@@ -8,9 +8,10 @@ using System.Linq;
 using CaliberData;
 using AlmeVo;
 using System.Data.OleDb;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using System.Xml.Serialization;
 using StaticObjects.Classes;
+using Enums = AlmeVo.Enums;
 
 namespace CommonClasses
 {

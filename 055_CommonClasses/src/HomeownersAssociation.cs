@@ -1,6 +1,6 @@
 using System;
 using AlmeVo;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 
 namespace CommonClasses
 {

@@ -7,7 +7,7 @@ using System.Data;
 using System.Data.OleDb;
 using System.Linq;
 using CaliberData;
-using Encryption;
+using Encryption = BinarySerializer.Encryption;
 using AlmeVo;
 
 #endregion

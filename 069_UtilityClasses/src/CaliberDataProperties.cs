@@ -1,4 +1,4 @@
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 
 namespace UtilityClasses
 {

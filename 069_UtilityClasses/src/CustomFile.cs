@@ -5,7 +5,7 @@ using System.Data;
 using System.Data.OleDb;
 using System.Linq;
 using AlmeVo;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 
 
 namespace UtilityClasses

@@ -83,8 +83,8 @@ namespace Caliber.GLModels
         /// <returns>True indicates success</returns>
         public override bool Validate()
         {
-            // True for an empty transaction; evaluation stops at the first record that fails.
-            return this.GLRecords.All(t => t.Validate());
+            // Debits must balance credits and every record must pass (GLTransactionABS.Validate).
+            return base.Validate();
         }
 
         /// <summary>

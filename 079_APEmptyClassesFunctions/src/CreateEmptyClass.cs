@@ -9,7 +9,7 @@ using static APStatic.Enums.APEnums;
 using Caliber.Models.Alerts;
 using Caliber.Models.General;
 using GLEmtpyClasses;
-using AlmeVo.Enums;
+using ObjectTypes = AlmeVo.Enums.ObjectTypes;
 
 namespace APEmptyClasses.Functions
 {
@@ -114,7 +114,7 @@ namespace APEmptyClasses.Functions
         {
             // The 0 passed here matches the invoice ID 0 that GetEmptyInvoice uses for an invoice
             // not yet saved.
-            return new APInvoiceDetails(0) { PayeeType = ObjectTypes.NA_PyTo };
+            return new APInvoiceDetails(0) { PayeeType = ObjectTypes.None };
         }
 
         public APInvoiceDatesAbs GetEmptyInvoiceDates()
@@ -237,7 +237,7 @@ namespace APEmptyClasses.Functions
             {
                 PayeeID = -1,
                 DisplayName = "<new payee>",
-                PayeeType = ObjectTypes.Null_Na
+                PayeeType = ObjectTypes.None
             };
         }
     }

@@ -4,7 +4,7 @@ using System.Data;
 using System.Data.OleDb;
 using CaliberData;
 using AlmeVo;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using Abstracts.General;
 
 namespace GLData

@@ -3,7 +3,7 @@ using System.Data;
 using System.Data.OleDb;
 using CaliberData;
 using AlmeVo;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using System.Collections;
 using APStatic.Enums;
 using Caliber.GLModels;

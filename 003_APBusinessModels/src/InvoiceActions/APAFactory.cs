@@ -55,8 +55,6 @@ namespace APBusiness.Models.InvoiceActions
                     return CreateApprovalAction(eActionType, iUserID, sUserDisplayName, oStage, iInvoiceID, bApproved, dtRelevantDate);
                 
                 case APEnums.WorkFlowActionTypes.INVOICE_LINE_ITEM_DELETED:
-                    // The text opens with a quote, and no closing quote is added before the " - "
-                    // suffix.
                     var d = new APALineItemRemoved
                     {
                         ActionTakenDate = dtRelevantDate,
@@ -64,7 +62,7 @@ namespace APBusiness.Models.InvoiceActions
                         TakenBy = iUserID,
                         StageID = oStage.StageID,
                         InvoiceID = iInvoiceID,
-                        ActionText = "'" + oStage.StageName + " - Line Item Removed By: "
+                        ActionText = "'" + oStage.StageName + "' - Line Item Removed By: "
                                      + sUserDisplayName
                     };
                     return d;
@@ -129,9 +127,7 @@ namespace APBusiness.Models.InvoiceActions
                     return j;
                 case APEnums.WorkFlowActionTypes.REJECTED:
                 case APEnums.WorkFlowActionTypes.FUTURE_REJECTED_RECEIVED:
-                    // This case stamps the current clock time instead of dtRelevantDate, unlike
-                    // every other case.
-                    var k = new APARejected{ActionTakenDate = DateTime.Now,ActionType = eActionType,
+                    var k = new APARejected{ActionTakenDate = dtRelevantDate,ActionType = eActionType,
                         TakenBy = iUserID,StageID = oStage.StageID,InvoiceID = iInvoiceID};
                     sActionText = eActionType == APEnums.WorkFlowActionTypes.REJECTED ? "' performed by " : "' cleared by ";
                     k.ActionText = "'" + oStage.StageName + sActionText + sUserDisplayName;

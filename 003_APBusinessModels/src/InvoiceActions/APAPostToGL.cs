@@ -13,6 +13,58 @@ namespace APBusiness.Models.InvoiceActions
         #region Implementation of IPostToGL
 
         /// <summary>
+        /// Posts each of the invoice's GL transactions that has no ID yet: it gets a new transaction
+        /// ID (recorded on this action too), its records are saved under it, and it is linked to the
+        /// invoice. A transaction that does not balance, or a failed save, throws.
+        /// </summary>
+        public void PostToGL(object oInvoice, object oAppConnObj)
+        {
+            APInvoiceAbs o = (APInvoiceAbs)oInvoice;
+            UserConnectionABS userConnObj = (UserConnectionABS)oAppConnObj;
+            if (o.GLTransactions == null)
+            {
+                return;
+            }
+
+            var o2 = new SaveFunctionsBusiness(userConnObj.ConnectionString, userConnObj.ConnectionType, userConnObj.DisplayName, userConnObj.Password, userConnObj.UserID, userConnObj.Username, userConnObj.WebServiceUrl);
+            string sMessage = "";
+            foreach (GLTransactionABS oTransaction in o.GLTransactions)
+            {
+                if (oTransaction.TCID != 0 || oTransaction.GLRecords == null)
+                {
+                    continue;
+                }
+                if (!oTransaction.Validate())
+                {
+                    throw new Exception("GL transaction of invoice " + o.InvoiceID + " does not balance.");
+                }
+
+                int iTransactionID = 0;
+                if (!o2.GetNewTransactionID(ref iTransactionID, ref sMessage))
+                {
+                    throw new Exception(sMessage);
+                }
+                oTransaction.TCID = iTransactionID;
+                oTransaction.InvoiceID = o.InvoiceID;
+                this.GLTransactionID = iTransactionID;
+
+                foreach (GLRecordABS oRecord in oTransaction.GLRecords)
+                {
+                    oRecord.TransactionID = iTransactionID;
+                    int iGLRecordID = 0;
+                    if (!o2.SaveGLRecord(oRecord.GLID, oRecord.ClientID, iTransactionID, oRecord.Account.AccountID, oRecord.PostingDate, oRecord.Source, oRecord.Debit, oRecord.Amount,
+                        oRecord.CostCenterDisplay == null ? 0 : oRecord.CostCenterDisplay.CostCenterID, oRecord.Description, oRecord.Reconciled, oRecord.ReconcileID, oRecord.LongDescription,
+                        false, ref iGLRecordID, ref sMessage))
+                    {
+                        throw new Exception(sMessage);
+                    }
+                    oRecord.GLID = iGLRecordID;
+                }
+                o2.LinkGLTransactionToInvoice(oTransaction, o.InvoiceDates.PostingDate);
+            }
+        }
+
+        /// <summary>
         /// Posts the reverse of the original action's GL transaction as a new transaction, and
         /// records that transaction's ID on newAction. The first three failures are reported
         /// through helper or by an early return.

@@ -1,5 +1,5 @@
 using Abstracts.AP.Payments;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using System;
 using System.Reflection;
 using System.IO;

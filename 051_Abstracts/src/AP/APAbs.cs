@@ -1,11 +1,10 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using APStatic;
 using APStatic.Enums;
 using Abstracts.General;
-using AlmeVo.ValuedEnums;
 
 namespace Abstracts.AP
 {

@@ -1,5 +1,5 @@
 using Abstracts.General;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 
 namespace Abstracts.AP
 {

@@ -1,7 +1,7 @@
 using System;
 using System.Collections.Generic;
 using Abstracts.General;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 
 namespace Abstracts.AP
 {

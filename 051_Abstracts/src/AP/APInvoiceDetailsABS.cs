@@ -1,5 +1,5 @@
 using System;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using Abstracts.General;
 
 namespace Abstracts.AP

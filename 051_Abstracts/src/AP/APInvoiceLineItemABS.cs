@@ -43,7 +43,7 @@ namespace Abstracts.AP
         public string VendorLICode { get; set; } = "";
         public decimal UnitPrice { get; set; }
         public int GLTransactionID { get; set; } = 0;
-        public AlmeVo.Enums.ObjectStates ObjectState { get; set; } = AlmeVo.Enums.ObjectStates.Active;
+        public AlmeVo.Enums.ObjectStates ObjectState { get; set; } = AlmeVo.Enums.ObjectStates.NoChange;
         public decimal RecNextAmount { get; set; }
         public RentalInvoicePostingCodeAbs RentalPostingCode { get; set; } = null;
         public RentalOwnerAPAbs RentalOwner { get; set; } = null;

@@ -3,7 +3,7 @@ using System.Collections;
 using System.Collections.Generic;
 
 using AlmeVo;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 
 namespace Abstracts.Alerts;
 

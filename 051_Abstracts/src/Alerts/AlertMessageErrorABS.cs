@@ -2,7 +2,7 @@
 
 
 using AlmeVo;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 
 #endregion
 

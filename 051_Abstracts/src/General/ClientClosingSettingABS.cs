@@ -1,5 +1,5 @@
 using System;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 
 namespace Abstracts.General
 {
@@ -32,7 +32,7 @@ namespace Abstracts.General
         {
             try
             {
-                return dtPostingDate > ClosingDate(eClosingType);
+                return dtPostingDate.Date > ClosingDate(eClosingType).Date;
             }
             catch
             {

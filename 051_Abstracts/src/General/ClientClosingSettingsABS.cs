@@ -1,7 +1,7 @@
 using System.Collections.Generic;
 using System.Collections.ObjectModel;
 using System.Linq;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 
 namespace Abstracts.General
 {
@@ -31,7 +31,7 @@ namespace Abstracts.General
 
             try
             {
-                return dtPostingDate > oClientClosingSetting.ClosingDate(eClosingType);
+                return dtPostingDate.Date > oClientClosingSetting.ClosingDate(eClosingType).Date;
             }
             catch
             {

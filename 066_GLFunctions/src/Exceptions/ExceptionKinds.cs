@@ -57,9 +57,7 @@ namespace GLFunctions.Exceptions
                         sb.AppendFormat("\nDescription: {0}", line.Description);
                     }
                     sb.AppendFormat("\nDebit: {0}", line.Debit);
-                    // Writes the label with no value, so the next field starts on its own line
-                    // directly after it.
-                    sb.Append("\nClientID: ");
+                    sb.AppendFormat("\nClientID: {0}", line.ClientID);
                     sb.AppendFormat("\nAmount: {0}", line.Amount);
                     // A null Account is reported in the text instead of failing while the message
                     // is built.

@@ -2572,7 +2572,7 @@ namespace BinaryClient
             // The initial values are only defaults; both are overwritten by the frame header that
             // ReadAllBytesFromServerResponse reads.
             BinarySerializer.BinaryContentType contentType = BinarySerializer.BinaryContentType.MultipleResult;
-            var contentReceived = stream.ReadAllBytesFromServerResponse(ref compression, ref contentType, OnProgressChanged);
+            var contentReceived = stream.ReadAllBytesFromServerResponse(out compression, out contentType, OnProgressChanged);
 
             // Integer division happens before the widening to double, so the value is in whole
             // kilobytes despite the name. For example, 1500 bytes gives 1.

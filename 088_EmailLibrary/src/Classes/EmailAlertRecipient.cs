@@ -1,6 +1,6 @@
 using CaliberData;
 using CommonClasses;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using System;
 using System.Collections.Generic;
 using System.Data;

@@ -1,5 +1,5 @@
 using CaliberData;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using System;
 using System.Collections.Generic;
 using System.Data;

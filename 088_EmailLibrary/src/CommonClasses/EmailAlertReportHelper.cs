@@ -1,6 +1,6 @@
 namespace CommonClasses {
     using AlmeVo;
-    using AlmeVo.Enums;
+    using static AlmeVo.Enums;
     using EmailLibrary.Classes;
 
     using System.Data;

@@ -43,7 +43,7 @@ Partial Public Class Data
             ' GetDate() is evaluated by the database server, not the client. The iNull result is
             ' concatenated into the SQL without quotes, so it must render as a numeric literal or
             ' the statement will not parse.
-            S &= "7, 'Vendor Import','Vendors','VendorID',6,0,GetDate()," & iNull(Globals.gUsr.RefID, 1, True) & ")"
+            S &= "7, 'Vendor Import','Vendors','VendorID',6,0,GetDate()," & iNull(SharedObjects.Globals.gUsr.RefID, 1, True) & ")"
             SQLých.Add(S)
             ' Every VALUES list must match the 21-column list position by position. The column
             ' list is repeated verbatim in each statement, so adding a column means editing every

@@ -23,6 +23,7 @@ Namespace CaliberData
             WebService
             Direct
             BinaryService
+            DirectDB = Direct ' the name the main form's status glyph reads
         End Enum
 
         Public Delegate Sub GLEntriesPostedEventHandler(ByVal AccountID As Integer, ByVal Amount As Decimal)
@@ -324,7 +325,7 @@ Namespace CaliberData
             al.Add(BuildParam.BuildParam(OleDb.OleDbType.Integer, SharedObjects.Globals.gUsr.RefID, "@RefID", ParameterDirection.Input, 0))
             al.Add(BuildParam.BuildParam(OleDb.OleDbType.Integer, SharedObjects.Globals.gUsr.UserType, "@UserType", ParameterDirection.Input, 0))
             ' The database receives the ENCRYPT64 form, while gUsr keeps the value as typed.
-            al.Add(BuildParam.BuildParam(OleDb.OleDbType.VarChar, Functions.ENCRYPT64(NewPassword), "@NewPassword", ParameterDirection.Input, 0))
+            al.Add(BuildParam.BuildParam(OleDb.OleDbType.VarChar, SharedObjects.Functions.ENCRYPT64(NewPassword), "@NewPassword", ParameterDirection.Input, 0))
             Return CType(al.ToArray(GetType(OleDb.OleDbParameter)), OleDb.OleDbParameter())
         End Function
 

@@ -58,7 +58,7 @@ Partial Public Class Data : Implements IDisposable
 				Dim sSQL As String = ""
 				Dim dsExisting As New DataSet
 				sSQL = "SELECT ID,FileName,RelativePath,FileDate,FileVersion,PackageVersion FROM UpgradeFiles " _
-				& "WHERE FileType = " & iNull(UpgradeFileTypes.Desktop, 1, True)
+				& "WHERE FileType = " & iNull(UpgradeFile.FileTypes.Desktop, 1, True)
 				If Not SelectFill(sSQL, "UpgradeFiles", dsExisting, erMsg) Then
 					MsgBox(erMsg, MsgBoxStyle.Exclamation, gBrandName)
 					Return False
@@ -319,7 +319,7 @@ Partial Public Class Data : Implements IDisposable
 
 				Dim dsExisting As New DataSet
 				sSQL = "SELECT ID,FileName,RelativePath,FileDate,FileVersion,PackageVersion FROM UpgradeFiles " _
-				& "WHERE FileType = " & iNull(UpgradeFileTypes.Desktop, 1, True)
+				& "WHERE FileType = " & iNull(UpgradeFile.FileTypes.Desktop, 1, True)
 				If Not SelectFill(sSQL, "UpgradeFiles", dsExisting, erMsg) Then
 					MsgBox(erMsg, MsgBoxStyle.Exclamation, gBrandName)
 					Return False

@@ -108,7 +108,7 @@ Partial Public Class Data
 
             End Using
             If Not ConnectionType = Enums.ConnectionTypes.Binary AndAlso Not ConnectionType = Enums.ConnectionTypes.BinaryLog Then
-                mSettings.ConnectionType = Enums.ConnectionTypes.Direct
+                mSettings.ConnectionType = Enums.ConnectionTypes.WebServiceOnly
                 mSettings.InjectURL(result)
                 RefreshUrl()
             End If
@@ -147,7 +147,7 @@ Partial Public Class Data
 
     Public Function Login(ByRef eMsg As String) As Boolean
         Dim gotPsw As Boolean = False
-        If mSettings.ConnectionType = Enums.ConnectionTypes.Direct Then
+        If mSettings.ConnectionType = Enums.ConnectionTypes.WebServiceOnly Then
             gotPsw = True
         End If
         'Direct connection
@@ -338,7 +338,7 @@ Partial Public Class Data
         Dim sw = Stopwatch.StartNew()
         Try
             Dim gotJ As Boolean = False
-            If mSettings.ConnectionType = Enums.ConnectionTypes.Direct Then
+            If mSettings.ConnectionType = Enums.ConnectionTypes.WebServiceOnly Then
                 gotJ = True
             End If
             'Direct connection

@@ -33,9 +33,9 @@ Partial Public Class Data
             Try
                 Dim bDirectLogic As Boolean
 
-                ' A Direct setting matches neither block below and goes straight to the ws call at
+                ' A WebServiceOnly setting matches neither block below and goes straight to the ws call at
                 ' the end.
-                bDirectLogic = mSettings.ConnectionType = Enums.ConnectionTypes.Direct
+                bDirectLogic = mSettings.ConnectionType = Enums.ConnectionTypes.WebServiceOnly
                 ' Both of these settings query through an OLE DB connection built from
                 ' ConnectionString, and a success is reported as Direct.
                 If mSettings.ConnectionType = Enums.ConnectionTypes.BinaryPrimary Or mSettings.ConnectionType = Enums.ConnectionTypes.BinaryFallback Then

@@ -20,7 +20,7 @@ Partial Public Class Data : Implements IDisposable
 
 
 	Public Function Insert(sql As String, ByRef erMsg As String) As Boolean
-		Using _appTrace As MethodTimeLogger = MethodTimeLogger.Create(MethodInfo.GetCurrentMethod(), group:="Data.Command", parameters:={sql, erMsg})
+		Using _appTrace As MethodTimer = MethodTimer.Create(MethodInfo.GetCurrentMethod(), group:="Data.Command", parameters:={sql, erMsg})
 			Try
 				Dim TryWebService As Boolean = (mSettings.ConnectionType = Enums.ConnectionTypes.WebServiceOnly)
 				If ((mSettings.ConnectionType = Enums.ConnectionTypes.DirectOnly) Or (mSettings.ConnectionType = Enums.ConnectionTypes.DirectServiceBackup)) Then
@@ -105,7 +105,7 @@ Partial Public Class Data : Implements IDisposable
 	End Function
 
 	Public Function InsertUnique(sql As String, ByRef erMsg As String, ByRef id As Integer) As Boolean
-		Using _appTrace As MethodTimeLogger = MethodTimeLogger.Create(MethodInfo.GetCurrentMethod(), group:="Data.Command", parameters:={sql, erMsg, id})
+		Using _appTrace As MethodTimer = MethodTimer.Create(MethodInfo.GetCurrentMethod(), group:="Data.Command", parameters:={sql, erMsg, id})
 			Try
 				Try
 
@@ -214,7 +214,7 @@ Partial Public Class Data : Implements IDisposable
 	End Function
 
 	Public Function ExecuteSQL(ByVal SQL As String, ByRef erMsg As String, Optional ByVal parameters As List(Of OleDbParameter) = Nothing) As Boolean
-		Using _appTrace As MethodTimeLogger = MethodTimeLogger.Create(MethodInfo.GetCurrentMethod(), group:="Data.Command", parameters:={SQL, erMsg, parameters})
+		Using _appTrace As MethodTimer = MethodTimer.Create(MethodInfo.GetCurrentMethod(), group:="Data.Command", parameters:={SQL, erMsg, parameters})
 			Try
 				Try
 					Dim TryWebService As Boolean = (mSettings.ConnectionType = Enums.ConnectionTypes.WebServiceOnly)
@@ -300,7 +300,7 @@ Partial Public Class Data : Implements IDisposable
 	End Function
 
 	Public Function Update(sql As String, ByRef erMsg As String) As Boolean
-		Using _appTrace As MethodTimeLogger = MethodTimeLogger.Create(MethodInfo.GetCurrentMethod(), group:="Data.Command", parameters:={sql, erMsg})
+		Using _appTrace As MethodTimer = MethodTimer.Create(MethodInfo.GetCurrentMethod(), group:="Data.Command", parameters:={sql, erMsg})
 			Try
 				Try
 					Dim TryWebService As Boolean = (mSettings.ConnectionType = Enums.ConnectionTypes.WebServiceOnly)

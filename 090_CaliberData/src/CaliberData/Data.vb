@@ -201,7 +201,7 @@ Namespace CaliberData
             ' gUsr is global. This overload creates a user only when none exists, while the
             ' overload taking a Usr always replaces it.
             If gUsr Is Nothing Then
-                gUsr = New Usr(iUserID, UserTypes.Employee, sUsername, sPassword)
+                gUsr = New SharedObjects.Usr(iUserID, AlmeVo.Enums.UserTypes.Employee, sUsername, sPassword)
                 LoadUserRoleProperties()
             End If
             mSettings = New ConnectionSettings
@@ -221,7 +221,7 @@ Namespace CaliberData
             bc.PortNumber = mSettings.BinaryServerPort
         End Sub
 
-        Public Sub New(cnSTR As String, wsURL As String, connType As ConnectionTypes, uusr As Usr)
+        Public Sub New(cnSTR As String, wsURL As String, connType As ConnectionTypes, uusr As SharedObjects.Usr)
             Dim Pwd As String
             mCurrentConnectionType = connType
             gUsr = uusr

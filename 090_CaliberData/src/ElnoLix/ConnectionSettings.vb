@@ -8,7 +8,7 @@ Imports BinarySerializer47
 Imports StaticObjects
 Imports System.Text.RegularExpressions
 
-Namespace ElnoLix
+Namespace CaliberData
     Public Class ConnectionSettings
 
 

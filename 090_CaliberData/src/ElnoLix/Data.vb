@@ -8,7 +8,7 @@ imports System.Data.OleDb
 
 #End Region
 
-Namespace ElnoLix
+Namespace CaliberData
 Partial Public Class Data
     Implements IDisposable
 
@@ -16,17 +16,6 @@ Partial Public Class Data
 
     #Region "Private"
 
-    Private mSettings As ConnectionSettings
-    Private SQL As String
-    Private ws As CaliberWS.wsCaliber
-    Dim bc As BinaryClient.BinClient
-    Public Event GotConnectionType As GotConnectionTypeEventHandler
-    ''' <summary>
-    ''' This sets both the size above which web-service uploads are split and the size of each
-    ''' piece.
-    ''' </summary>
-    Private mMaxWebChunkLength As Integer
-	Private _logger As Serilog.ILogger
 
     #End Region
 

@@ -4,7 +4,7 @@ Imports AlmeVo.xNullFunctions
 Imports SharedObjects
 Imports LoggingService
 
-Namespace ElnoLix
+Namespace CaliberData
 ''' <summary>
 ''' One posting line of a ledger entry. Amount is held at two decimals, and Source is stored and
 ''' sent as the integer value of GLSources.

@@ -5,7 +5,7 @@ Imports Serilog
 Imports SharedObjects
 Imports LoggingService
 
-Namespace ElnoLix
+Namespace CaliberData
 
 
     ''' <summary>

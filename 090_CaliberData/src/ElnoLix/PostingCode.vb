@@ -1,11 +1,10 @@
 Imports System.Data.OleDb
 Imports AlmeVo.xNullFunctions
 Imports SharedObjects.Globals
-Imports AlmeVo
 Imports AlmeVo.BuildParam
 Imports AlmeVo.Enums
 Imports LoggingService
-Namespace ElnoLix
+Namespace CaliberData
 ''' <summary>
 ''' One posting code record. It is filled from a database row or by property setters, copied member
 ''' by member, and written back through the SavePostingCode and CPG_SetPostingCode procedures.

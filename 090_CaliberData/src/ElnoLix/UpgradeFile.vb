@@ -1,4 +1,4 @@
-Namespace ElnoLix
+Namespace CaliberData
 ''' <summary>
 ''' Describes one file in an upgrade package: where it goes, what kind of client it is for, its
 ''' version and change date, and its contents as raw bytes.

@@ -3,7 +3,7 @@ Option Explicit On
 
 Imports AlmeVo
 
-Namespace ElnoLix
+Namespace CaliberData
 Public Class ConnectionSettingsCollection
     Inherits CollectionBase
     Private bIsLoading As Boolean = False

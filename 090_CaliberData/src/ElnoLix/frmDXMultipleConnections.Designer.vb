@@ -1,4 +1,4 @@
-Namespace ElnoLix
+Namespace CaliberData
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmDXMultipleConnections
     Inherits DevExpress.XtraEditors.XtraForm

@@ -4,7 +4,7 @@ Imports DevExpress.XtraEditors
 Imports SharedObjects
 Imports System.ComponentModel
 
-Namespace ElnoLix
+Namespace CaliberData
 Public Class frmDXMultipleConnections
     Dim csCollection As ConnectionSettingsCollection
     Dim curCS As ConnectionSettings
@@ -40,7 +40,7 @@ Public Class frmDXMultipleConnections
     Public Sub New(ByRef cs As ConnectionSettings)
         InitializeComponent()
 
-        Me.Icon = Globals.Favicon
+        Me.Icon = SharedObjects.Globals.Favicon
         Me.curCS = cs
     End Sub
     Private Sub frmDXMultipleConnections_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load

@@ -1,6 +1,6 @@
 Imports AlmeVo
 
-Namespace ElnoLix
+Namespace CaliberData
 Partial Public Class frmLogin
     Inherits DevExpress.XtraEditors.XtraForm
 

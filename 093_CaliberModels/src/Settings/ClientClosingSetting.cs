@@ -1,7 +1,7 @@
 using System;
 using System.Data;
 using Abstracts.General;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 
 namespace Caliber.Models.Settings
 {

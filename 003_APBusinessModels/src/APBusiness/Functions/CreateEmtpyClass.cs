@@ -3,7 +3,7 @@ using Abstracts.AP;
 using Abstracts.General;
 using APBusiness.Models;
 using Caliber.Models.General;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 
 namespace APBusiness.Functions
 {
@@ -21,7 +21,7 @@ namespace APBusiness.Functions
             try
             {
                 // A new details object defaults its payee type to client.
-                return new APInvoiceDetails(iInvoiceID) { PayeeType = ObjectTypes.OBJECT_TYPE_CLIENT };
+                return new APInvoiceDetails(iInvoiceID) { PayeeType = ObjectTypes.Client };
             }
             catch (Exception)
             {

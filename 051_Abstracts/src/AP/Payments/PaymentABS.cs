@@ -4,7 +4,7 @@ using System;
 using System.Collections.Generic;
 
 using AlmeVo;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 
 using Abstracts.General;
 

@@ -3,7 +3,7 @@
 using System.Drawing;
 
 using AlmeVo;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 
 #endregion
 

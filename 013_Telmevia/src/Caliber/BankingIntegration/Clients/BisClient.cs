@@ -233,9 +233,9 @@ namespace Caliber.BankingIntegration.Clients
 
             try
             {
-                // Port -1 keeps UriBuilder from writing the default port into the URL. CheckNumber
+                // Port -1 keeps UriBuilder from writing the default port into the URL; a service on another port keeps it. CheckNumber
                 // is placed in the path without escaping.
-                var builder = new UriBuilder(string.Format("{0}AP/CheckImages/{1}", _client.BaseAddress, checkImagesRequest.CheckNumber)) { Port = -1 };
+                var builder = new UriBuilder(string.Format("{0}AP/CheckImages/{1}", _client.BaseAddress, checkImagesRequest.CheckNumber)) { Port = _client.BaseAddress.IsDefaultPort ? -1 : _client.BaseAddress.Port };
                 // ParseQueryString gives a collection whose ToString URL-encodes the values. A
                 // null value drops the pair's value, not the key.
                 var query = HttpUtility.ParseQueryString(builder.Query);
@@ -285,7 +285,7 @@ namespace Caliber.BankingIntegration.Clients
             {
                 // The path is the AR endpoint here, versus AP for check images. The response type
                 // is the same as for check images.
-                var builder = new UriBuilder(string.Format("{0}AR/CheckImages/{1}", _client.BaseAddress, paymentImagesRequest.CheckNumber)) { Port = -1 };
+                var builder = new UriBuilder(string.Format("{0}AR/CheckImages/{1}", _client.BaseAddress, paymentImagesRequest.CheckNumber)) { Port = _client.BaseAddress.IsDefaultPort ? -1 : _client.BaseAddress.Port };
                 var query = HttpUtility.ParseQueryString(builder.Query);
                 query["bankAccountNumber"] = paymentImagesRequest.BankAccountNumber?.Trim();
                 query["ownerId"] = paymentImagesRequest.HomeOwnerId;
@@ -428,7 +428,7 @@ namespace Caliber.BankingIntegration.Clients
                 }
                 _client.DefaultRequestHeaders.Add("BankAdditionalParameters", JsonConvert.SerializeObject(bankAdditionalParameters));
 
-                var builder = new UriBuilder(string.Format("{0}Accounts/{1}/Transactions", _client.BaseAddress, ToPathSegment(pendingTransactionsRequest.AccountNumber))) { Port = -1 };
+                var builder = new UriBuilder(string.Format("{0}Accounts/{1}/Transactions", _client.BaseAddress, ToPathSegment(pendingTransactionsRequest.AccountNumber))) { Port = _client.BaseAddress.IsDefaultPort ? -1 : _client.BaseAddress.Port };
                 var query = HttpUtility.ParseQueryString(builder.Query);
                 // Dates are sent as yyyy-MM-dd with the time part dropped. With the current
                 // culture, a non-Gregorian calendar could change the digits.

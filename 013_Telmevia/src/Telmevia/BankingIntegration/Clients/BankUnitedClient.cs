@@ -1,4 +1,4 @@
-using Telmevia.BankingIntegration.Models;
+using Caliber.BankingIntegration.Models;
 using Integrations;
 using Newtonsoft.Json;
 using System;
@@ -7,7 +7,7 @@ using System.Linq;
 using System.Net.Http;
 using System.Web;
 
-namespace Telmevia.BankingIntegration.Clients
+namespace Caliber.BankingIntegration.Clients
 {
     public class BankUnitedClient
     {

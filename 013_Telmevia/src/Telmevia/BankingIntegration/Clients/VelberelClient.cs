@@ -1,4 +1,4 @@
-using Telmevia.BankingIntegration.Models;
+using Caliber.BankingIntegration.Models;
 using Integrations;
 using Newtonsoft.Json;
 using System;
@@ -7,7 +7,7 @@ using System.Net.Http;
 using System.Net.Http.Headers;
 using System.Text;
 
-namespace Telmevia.BankingIntegration.Clients
+namespace Caliber.BankingIntegration.Clients
 {
 
     public class VelberelClient

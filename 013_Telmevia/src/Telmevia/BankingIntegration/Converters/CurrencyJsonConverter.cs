@@ -2,7 +2,7 @@ using System;
 using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
 
-namespace Telmevia.BankingIntegration.Converters
+namespace Caliber.BankingIntegration.Converters
 {
     /// <summary>
     /// Handles decimal and nullable decimal values as two-decimal currency.

@@ -1,4 +1,4 @@
-namespace Telmevia.BankingIntegration.Models
+namespace Caliber.BankingIntegration.Models
 {
     /// <summary>
     /// Base for bank responses that carry only the key identifying which bank produced them.

@@ -1,4 +1,4 @@
-namespace Telmevia.BankingIntegration.Models
+namespace Caliber.BankingIntegration.Models
 {
     /// <summary>
     /// Holds either a username and password pair or a bare token; the constructor used decides

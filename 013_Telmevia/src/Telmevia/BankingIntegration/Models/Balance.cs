@@ -1,8 +1,8 @@
-using Telmevia.BankingIntegration.Converters;
+using Caliber.BankingIntegration.Converters;
 using Newtonsoft.Json;
 using System;
 
-namespace Telmevia.BankingIntegration.Models
+namespace Caliber.BankingIntegration.Models
 {
     public class Balance
     {

@@ -1,4 +1,4 @@
-namespace Telmevia.BankingIntegration.Models
+namespace Caliber.BankingIntegration.Models
 {
     /// <summary>
     /// Per-bank connection settings; property names are lower-case and used as they stand.

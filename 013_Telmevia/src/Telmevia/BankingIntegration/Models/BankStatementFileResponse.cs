@@ -1,6 +1,6 @@
 using Newtonsoft.Json;
 
-namespace Telmevia.BankingIntegration.Models
+namespace Caliber.BankingIntegration.Models
 {
     /// <summary>
     /// File download payload. Every field, including lastModified and enableRangeProcessing, is

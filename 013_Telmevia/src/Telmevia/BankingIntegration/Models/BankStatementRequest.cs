@@ -1,4 +1,4 @@
-namespace Telmevia.BankingIntegration.Models
+namespace Caliber.BankingIntegration.Models
 {
     /// <summary>
     /// Statement lookup request. Identity and type fields default to empty strings, while account,

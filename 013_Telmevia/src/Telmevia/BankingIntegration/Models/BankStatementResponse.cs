@@ -1,7 +1,7 @@
 using Newtonsoft.Json;
 using System;
 
-namespace Telmevia.BankingIntegration.Models
+namespace Caliber.BankingIntegration.Models
 {
     /// <summary>
     /// Type is always "Statement" unless overwritten; the JSON names id and filename map onto the

@@ -1,4 +1,4 @@
-namespace Telmevia.BankingIntegration.Models
+namespace Caliber.BankingIntegration.Models
 {
     /// <summary>
     /// Check image request. Date is a string and is passed on without parsing; name fields default

@@ -1,6 +1,6 @@
 using System.Collections.Generic;
 
-namespace Telmevia.BankingIntegration.Models
+namespace Caliber.BankingIntegration.Models
 {
     /// <summary>
     /// One page of results. PageSize is nullable and TotalCount is a long; the values are fixed at

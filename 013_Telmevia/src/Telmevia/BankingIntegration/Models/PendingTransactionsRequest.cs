@@ -1,6 +1,6 @@
 using System;
 
-namespace Telmevia.BankingIntegration.Models
+namespace Caliber.BankingIntegration.Models
 {
     /// <summary>
     /// Both dates default to the moment of construction, so an unset range covers a zero-length

@@ -1,6 +1,6 @@
 using System;
 
-namespace Telmevia.BankingIntegration.Models
+namespace Caliber.BankingIntegration.Models
 {
     /// <summary>
     /// CheckDate may be null. Amount is a non-nullable decimal, so when it is not set it is 0

@@ -1,6 +1,6 @@
 using Newtonsoft.Json;
 
-namespace Telmevia.BankingIntegration.Models
+namespace Caliber.BankingIntegration.Models
 {
     /// <summary>
     /// Adds nothing to AccountResponse beyond BankKey.

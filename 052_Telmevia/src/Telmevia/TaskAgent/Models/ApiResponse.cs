@@ -1,6 +1,6 @@
 using System.Net;
 
-namespace Telmevia.TaskAgent.Models
+namespace Caliber.TaskAgent.Models
 {
     /// <summary>
     /// Base for API results; derived responses add their payload to the HTTP status and reason.

@@ -1,4 +1,4 @@
-namespace Telmevia.TaskAgent.Models
+namespace Caliber.TaskAgent.Models
 {
     /// <summary>
     /// Holds a username and password pair used for API sign-in.

@@ -1,6 +1,6 @@
 using System.Collections.Generic;
 
-namespace Telmevia.TaskAgent.Models
+namespace Caliber.TaskAgent.Models
 {
     /// <summary>
     /// A bank, its transfer endpoints and the provider jobs it supports.

@@ -1,4 +1,4 @@
-namespace Telmevia.TaskAgent.Models
+namespace Caliber.TaskAgent.Models
 {
     /// <summary>
     /// One field of a cron expression, with the inclusive range its numeric value must fall in.

@@ -1,6 +1,6 @@
 using System.ComponentModel;
 
-namespace Telmevia.TaskAgent.Models
+namespace Caliber.TaskAgent.Models
 {
     /// <summary>
     /// How a bank exchanges data; the numbers must match the values sent over the API.

@@ -1,4 +1,4 @@
-namespace Telmevia.TaskAgent.Models
+namespace Caliber.TaskAgent.Models
 {
     /// <summary>
     /// Describes the layout of a delimited file: quoting and column and row separators.

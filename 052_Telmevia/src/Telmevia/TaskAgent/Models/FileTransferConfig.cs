@@ -1,6 +1,6 @@
 using Newtonsoft.Json;
 
-namespace Telmevia.TaskAgent.Models
+namespace Caliber.TaskAgent.Models
 {
     /// <summary>
     /// Connection and output settings for sending a job's file to a bank server.

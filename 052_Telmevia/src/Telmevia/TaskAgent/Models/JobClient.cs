@@ -1,4 +1,4 @@
-namespace Telmevia.TaskAgent.Models
+namespace Caliber.TaskAgent.Models
 {
     /// <summary>
     /// Links a job configuration to one client it applies to.

@@ -1,6 +1,6 @@
 using System.Collections.Generic;
 
-namespace Telmevia.TaskAgent.Models
+namespace Caliber.TaskAgent.Models
 {
     /// <summary>
     /// One step of a scheduled job; exactly which of the sub-configurations is set depends on the

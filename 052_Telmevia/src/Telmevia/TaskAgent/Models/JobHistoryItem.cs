@@ -1,6 +1,6 @@
 using System;
 
-namespace Telmevia.TaskAgent.Models
+namespace Caliber.TaskAgent.Models
 {
     /// <summary>
     /// One recorded run of a scheduled job, with times stored in UTC.

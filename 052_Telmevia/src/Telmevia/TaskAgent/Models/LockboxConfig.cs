@@ -1,6 +1,6 @@
 using Newtonsoft.Json;
 
-namespace Telmevia.TaskAgent.Models
+namespace Caliber.TaskAgent.Models
 {
     /// <summary>
     /// Settings for importing lockbox payment files from a bank.

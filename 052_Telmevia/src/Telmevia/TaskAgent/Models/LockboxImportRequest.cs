@@ -1,4 +1,4 @@
-namespace Telmevia.TaskAgent.Models
+namespace Caliber.TaskAgent.Models
 {
     /// <summary>
     /// Request to import lockbox transactions for a scheduled job with a chosen template.

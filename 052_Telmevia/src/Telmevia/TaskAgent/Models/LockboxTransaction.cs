@@ -1,6 +1,6 @@
 using System;
 
-namespace Telmevia.TaskAgent.Models
+namespace Caliber.TaskAgent.Models
 {
     /// <summary>
     /// One payment line read from a lockbox file.

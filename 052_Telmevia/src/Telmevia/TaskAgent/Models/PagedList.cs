@@ -1,7 +1,7 @@
 using System;
 using System.Collections.Generic;
 
-namespace Telmevia.TaskAgent.Models
+namespace Caliber.TaskAgent.Models
 {
     /// <summary>
     /// One page of results, plus the totals needed for navigation.

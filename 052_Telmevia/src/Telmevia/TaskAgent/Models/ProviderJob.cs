@@ -1,6 +1,6 @@
 using Newtonsoft.Json;
 
-namespace Telmevia.TaskAgent.Models
+namespace Caliber.TaskAgent.Models
 {
     /// <summary>
     /// A job type a bank supports, with how data is exchanged.

@@ -3,7 +3,7 @@ using Quartz;
 using System;
 using System.Linq;
 
-namespace Telmevia.TaskAgent.Models
+namespace Caliber.TaskAgent.Models
 {
     /// <summary>
     /// Six-field Quartz cron (second minute hour day-of-month month day-of-week) with readable

@@ -1,0 +1,100 @@
+// Stand-in for the DevExpress WinForms suite: DevExpress.LookAndFeel and DevExpress.Skins (skin names and colours).
+// Only the members the project's files call; colours come from the WinForms system colours.
+using System;
+using System.Drawing;
+
+namespace DevExpress.LookAndFeel
+{
+    public enum LookAndFeelStyle { Flat = 0, UltraFlat, Style3D, Office2003, Skin }
+
+    /// <summary>The look of a control; a skin is a name only, painting stays WinForms'.</summary>
+    public class UserLookAndFeel
+    {
+        static UserLookAndFeel defaultLF;
+        readonly object owner;
+        string skinName = "DevExpress Style";
+        public UserLookAndFeel(object owner) { this.owner = owner; }
+        public static UserLookAndFeel Default => defaultLF ?? (defaultLF = new UserLookAndFeel(null));
+        public UserLookAndFeel ActiveLookAndFeel => UseDefaultLookAndFeel && this != Default ? Default : this;
+        public bool UseDefaultLookAndFeel { get; set; } = true;
+        public bool UseWindowsXPTheme { get; set; }
+        public LookAndFeelStyle Style { get; set; } = LookAndFeelStyle.Skin;
+        public string SkinName { get => skinName; set { skinName = value; StyleChanged?.Invoke(this, EventArgs.Empty); } }
+        public string ActiveSkinName => ActiveLookAndFeel.SkinName;
+        public event EventHandler StyleChanged;
+        public void SetSkinStyle(string skinName) { UseDefaultLookAndFeel = false; SkinName = skinName; }
+        public void SetDefaultStyle() { UseDefaultLookAndFeel = true; }
+    }
+
+    public static class LookAndFeelHelper
+    {
+        /// <summary>A system colour as the current look paints it.</summary>
+        public static Color GetSystemColor(UserLookAndFeel lookAndFeel, Color color) => color;
+    }
+}
+
+namespace DevExpress.Skins
+{
+    /// <summary>An element of a skin: its colours.</summary>
+    public class SkinElement
+    {
+        public SkinElement(string name) { Name = name; }
+        public string Name { get; }
+        public SkinColor Color { get; } = new SkinColor();
+        public SkinColor Border { get; } = new SkinColor();
+        public SkinProperties Properties { get; } = new SkinProperties();
+    }
+
+    public class SkinColor
+    {
+        public Color BackColor { get; set; } = SystemColors.Window;
+        public Color BackColor2 { get; set; } = SystemColors.Window;
+        public Color ForeColor { get; set; } = SystemColors.WindowText;
+        public Color SolidImageCenterColor { get; set; } = SystemColors.Window;
+        public Color All { get => ForeColor; set { ForeColor = value; } }
+        public Color GetBackColor() => BackColor;
+        public Color GetForeColor() => ForeColor;
+    }
+
+    public class SkinProperties : System.Collections.Generic.Dictionary<string, object>
+    {
+        public Color GetColor(string name) => TryGetValue(name, out var v) && v is Color c ? c : Color.Empty;
+    }
+
+    /// <summary>A named set of skin elements; unknown names give a new element with system colours.</summary>
+    public class Skin
+    {
+        readonly System.Collections.Generic.Dictionary<string, SkinElement> elements = new System.Collections.Generic.Dictionary<string, SkinElement>();
+        public SkinElement this[string name]
+        {
+            get { if (!elements.TryGetValue(name, out var e)) elements[name] = e = new SkinElement(name); return e; }
+        }
+        public SkinProperties Properties { get; } = new SkinProperties();
+        public SkinProperties Colors { get; } = new SkinProperties();
+    }
+
+    public static class GridSkins
+    {
+        public const string SkinHeader = "Header";
+        public const string SkinHeaderSpecial = "HeaderSpecial";
+        public const string SkinGridRow = "GridRow";
+        public const string SkinGridOddRow = "GridOddRow";
+        public const string SkinGridEvenRow = "GridEvenRow";
+        public const string SkinGridLine = "GridLine";
+        public const string SkinGridEmptyArea = "GridEmptyArea";
+        static readonly System.Collections.Generic.Dictionary<string, Skin> skins = new System.Collections.Generic.Dictionary<string, Skin>();
+        public static Skin GetSkin(LookAndFeel.UserLookAndFeel lookAndFeel)
+        {
+            string name = lookAndFeel?.ActiveSkinName ?? "";
+            if (!skins.TryGetValue(name, out var s)) skins[name] = s = new Skin();
+            return s;
+        }
+    }
+
+    public static class CommonSkins
+    {
+        public const string SkinForm = "Form";
+        public const string SkinLabel = "Label";
+        public static Skin GetSkin(LookAndFeel.UserLookAndFeel lookAndFeel) => GridSkins.GetSkin(lookAndFeel);
+    }
+}

@@ -1,0 +1,441 @@
+// Stand-in for the DevExpress WinForms suite: DevExpress.XtraBars (BarManager, bars, bar items and links).
+// Only the members the project's files call. Each bar is a WinForms ToolStrip in one of the manager's dock
+// controls; each link of an item is a ToolStripItem, and a click raises the item's ItemClick.
+using System;
+using System.Collections;
+using System.Collections.Generic;
+using System.ComponentModel;
+using System.Drawing;
+using System.Linq;
+using System.Windows.Forms;
+using DevExpress.Utils;
+using DevExpress.XtraEditors;
+using DevExpress.XtraEditors.Repository;
+
+namespace DevExpress.XtraBars
+{
+    public enum BarDockStyle { None = 0, Left, Top, Right, Bottom, Standalone }
+    public enum BarItemLinkAlignment { Default = 0, Left, Right }
+    public enum BarItemVisibility { Always = 0, Never, OnlyInCustomizing, OnlyInRuntime }
+    public enum BarButtonStyle { Default = 0, Check, DropDown, CheckDropDown }
+    public enum BarItemPaintStyle { Standard = 0, Caption, CaptionGlyph, CaptionInMenu }
+
+    public class ItemClickEventArgs : EventArgs
+    {
+        public ItemClickEventArgs(BarItem item, BarItemLink link) { Item = item; Link = link; }
+        public BarItem Item { get; }
+        public BarItemLink Link { get; }
+    }
+    public delegate void ItemClickEventHandler(object sender, ItemClickEventArgs e);
+
+    /// <summary>A strip area at one side of the manager's form that holds bars.</summary>
+    public class BarDockControl : Panel
+    {
+        public BarDockControl() { AutoSize = true; AutoSizeMode = AutoSizeMode.GrowAndShrink; }
+        public BarManager Manager { get; set; }
+    }
+
+    public class BarDockControls : IEnumerable<BarDockControl>
+    {
+        internal readonly List<BarDockControl> list = new List<BarDockControl>();
+        public int Count => list.Count;
+        public BarDockControl this[int index] => list[index];
+        public BarDockControl this[BarDockStyle dock] => list.FirstOrDefault(d => d.Dock == ToDock(dock));
+        internal static DockStyle ToDock(BarDockStyle d) => d == BarDockStyle.Top ? DockStyle.Top : d == BarDockStyle.Bottom ? DockStyle.Bottom : d == BarDockStyle.Left ? DockStyle.Left : d == BarDockStyle.Right ? DockStyle.Right : DockStyle.None;
+        public IEnumerator<BarDockControl> GetEnumerator() => list.GetEnumerator();
+        IEnumerator IEnumerable.GetEnumerator() => list.GetEnumerator();
+    }
+
+    /// <summary>Keeps bars and items for a form; its dock controls are added to the form.</summary>
+    public class BarManager : Component, ISupportInitialize
+    {
+        Control form;
+        public BarManager()
+        {
+            foreach (var d in new[] { DockStyle.Top, DockStyle.Bottom, DockStyle.Left, DockStyle.Right })
+                DockControls.list.Add(new BarDockControl { Dock = d, Manager = this, CausesValidation = false });
+            Bars = new Bars(this);
+            Items = new BarManagerItems(this);
+        }
+        public BarManager(IContainer container) : this() { container?.Add(this); }
+        public BarDockControls DockControls { get; } = new BarDockControls();
+        public Bars Bars { get; }
+        public BarManagerItems Items { get; }
+        public object Images { get; set; }
+        public object LargeImages { get; set; }
+        public bool AllowShowToolbarsPopup { get; set; } = true;
+        public bool AllowCustomization { get; set; } = true;
+        public bool AllowQuickCustomization { get; set; } = true;
+        public int MaxItemId { get; set; }
+        public Bar MainMenu { get; set; }
+        public Bar StatusBar { get; set; }
+        public event ItemClickEventHandler ItemClick;
+        internal void RaiseItemClick(ItemClickEventArgs e) => ItemClick?.Invoke(this, e);
+        /// <summary>The control that hosts the bars; its Controls get the dock controls.</summary>
+        public Control Form
+        {
+            get => form;
+            set
+            {
+                if (form == value) return;
+                if (form != null) foreach (var d in DockControls) if (d.Parent == form) form.Controls.Remove(d);
+                form = value;
+                if (form != null) foreach (var d in DockControls) form.Controls.Add(d);
+            }
+        }
+        public void BeginInit() { }
+        public void EndInit() { }
+        public void BeginUpdate() { }
+        public void EndUpdate() { }
+        public void ForceInitialize() { }
+        public void ForceLinkCreate() { }
+        public int GetNewItemId() => ++MaxItemId;
+    }
+
+    public class Bars : CollectionBase, IEnumerable<Bar>
+    {
+        readonly BarManager manager;
+        internal Bars(BarManager manager) { this.manager = manager; }
+        public Bar this[int index] => (Bar)List[index];
+        public Bar this[string name] => this.FirstOrDefault(b => b.BarName == name);
+        public int Add(Bar bar) { int i = List.Add(bar); bar.Manager = manager; return i; }
+        public void AddRange(Bar[] bars) { foreach (var b in bars) Add(b); }
+        public void Remove(Bar bar) => List.Remove(bar);
+        public bool Contains(Bar bar) => List.Contains(bar);
+        IEnumerator<Bar> IEnumerable<Bar>.GetEnumerator() { foreach (Bar b in List) yield return b; }
+    }
+
+    public class BarManagerItems : CollectionBase, IEnumerable<BarItem>
+    {
+        readonly BarManager manager;
+        internal BarManagerItems(BarManager manager) { this.manager = manager; }
+        public BarItem this[int index] => (BarItem)List[index];
+        public int Add(BarItem item) { item.Manager = manager; return List.Contains(item) ? List.IndexOf(item) : List.Add(item); }
+        public void AddRange(BarItem[] items) { foreach (var i in items) Add(i); }
+        public void Remove(BarItem item) => List.Remove(item);
+        public bool Contains(BarItem item) => List.Contains(item);
+        IEnumerator<BarItem> IEnumerable<BarItem>.GetEnumerator() { foreach (BarItem b in List) yield return b; }
+    }
+
+    public class OptionsBar
+    {
+        public bool UseWholeRow { get; set; }
+        public bool AllowQuickCustomization { get; set; } = true;
+        public bool DisableClose { get; set; }
+        public bool DisableCustomization { get; set; }
+        public bool DrawDragBorder { get; set; } = true;
+        public bool MultiLine { get; set; }
+        public bool DrawBorder { get; set; } = true;
+    }
+
+    /// <summary>A toolbar: a WinForms ToolStrip shown in the manager's dock control for its DockStyle.</summary>
+    public class Bar
+    {
+        BarManager manager; BarDockStyle dockStyle = BarDockStyle.Top;
+        internal readonly ToolStrip Strip = new ToolStrip { GripStyle = ToolStripGripStyle.Hidden, Dock = System.Windows.Forms.DockStyle.Top };
+        public Bar() { ItemLinks = new BarItemLinkCollection(this); }
+        public Bar(BarManager manager) : this() { Manager = manager; }
+        public Bar(BarManager manager, string name) : this(manager) { BarName = name; Text = name; }
+        public string BarName { get; set; } = "";
+        public string Text { get; set; } = "";
+        public bool Visible { get => Strip.Visible; set => Strip.Visible = value; }
+        public int DockCol { get; set; }
+        public int DockRow { get; set; }
+        public OptionsBar OptionsBar { get; } = new OptionsBar();
+        public BarItemLinkCollection ItemLinks { get; }
+        public LinksInfo LinksPersistInfo { get; } = new LinksInfo();
+        public BarManager Manager { get => manager; set { manager = value; if (value != null && !value.Bars.Contains(this)) value.Bars.Add(this); Place(); } }
+        public BarDockStyle DockStyle { get => dockStyle; set { dockStyle = value; Place(); } }
+        void Place()
+        {
+            Strip.Parent?.Controls.Remove(Strip);
+            var dock = manager?.DockControls[dockStyle];
+            if (dock != null) dock.Controls.Add(Strip);
+        }
+        /// <summary>Shows an item on this bar and returns the new link.</summary>
+        public BarItemLink AddItem(BarItem item) => ItemLinks.Add(item);
+        public BarItemLink InsertItem(BarItemLink before, BarItem item) => ItemLinks.Insert(before == null ? ItemLinks.Count : ItemLinks.IndexOf(before), item);
+        public void AddItems(BarItem[] items) { foreach (var i in items) AddItem(i); }
+    }
+
+
+    public class LinkPersistInfo
+    {
+        public LinkPersistInfo(BarItem item) { Item = item; }
+        public LinkPersistInfo(BarItem item, bool beginGroup) { Item = item; BeginGroup = beginGroup; }
+        public BarItem Item { get; }
+        public bool BeginGroup { get; set; }
+    }
+
+    public class LinksInfo : List<LinkPersistInfo>
+    {
+        public new void AddRange(IEnumerable<LinkPersistInfo> items) => base.AddRange(items);
+    }
+
+    /// <summary>One place where an item is shown: a ToolStripItem on a bar.</summary>
+    public class BarItemLink
+    {
+        bool beginGroup;
+        internal ToolStripItem ToolItem;
+        internal ToolStripSeparator Separator;
+        internal BarItemLink(BarItem item, Bar bar) { Item = item; Bar = bar; }
+        public BarItem Item { get; }
+        public Bar Bar { get; }
+        public bool BeginGroup
+        {
+            get => beginGroup;
+            set
+            {
+                beginGroup = value;
+                if (value && Separator == null && ToolItem?.Owner != null) { Separator = new ToolStripSeparator(); ToolItem.Owner.Items.Insert(ToolItem.Owner.Items.IndexOf(ToolItem), Separator); }
+                if (!value && Separator != null) { Separator.Owner?.Items.Remove(Separator); Separator = null; }
+            }
+        }
+        public string Caption => Item.Caption;
+        public bool Visible => Item.Visibility != BarItemVisibility.Never;
+        public void HideHint() { if (ToolItem != null) ToolItem.ToolTipText = ""; }
+        public void ShowHint() { if (ToolItem != null) ToolItem.ToolTipText = Item.Hint; }
+        public void PerformClick() => Item.PerformClick(this);
+        public Rectangle ScreenBounds => ToolItem?.Owner == null ? Rectangle.Empty : ToolItem.Owner.RectangleToScreen(ToolItem.Bounds);
+    }
+
+    public class BarItemLinkCollection : IEnumerable<BarItemLink>, IEnumerable
+    {
+        readonly Bar bar;
+        readonly List<BarItemLink> list = new List<BarItemLink>();
+        internal BarItemLinkCollection(Bar bar) { this.bar = bar; }
+        public int Count => list.Count;
+        public BarItemLink this[int index] => list[index];
+        public int IndexOf(BarItemLink link) => list.IndexOf(link);
+        public BarItemLink Add(BarItem item) => Insert(list.Count, item);
+        internal BarItemLink Insert(int index, BarItem item)
+        {
+            var link = new BarItemLink(item, bar);
+            link.ToolItem = item.CreateToolItem(link);
+            list.Insert(index, link);
+            bar.Strip.Items.Insert(Math.Min(index, bar.Strip.Items.Count), link.ToolItem);
+            item.Links.Add(link);
+            item.ApplyToLink(link);
+            if (bar.Manager != null && !bar.Manager.Items.Contains(item)) bar.Manager.Items.Add(item);
+            return link;
+        }
+        public void Remove(BarItemLink link) { list.Remove(link); bar.Strip.Items.Remove(link.ToolItem); link.Item.Links.Remove(link); }
+        public void Clear() { foreach (var l in list.ToArray()) Remove(l); }
+        public IEnumerator<BarItemLink> GetEnumerator() => list.GetEnumerator();
+        IEnumerator IEnumerable.GetEnumerator() => list.GetEnumerator();
+    }
+
+    public class ImageUri { public string Uri { get; set; } = ""; }
+
+    public class BarItemImageOptions
+    {
+        readonly BarItem owner;
+        internal BarItemImageOptions(BarItem owner) { this.owner = owner; }
+        public Image Image { get => owner.Glyph; set => owner.Glyph = value; }
+        public Image LargeImage { get => owner.LargeGlyph; set => owner.LargeGlyph = value; }
+        public int ImageIndex { get; set; } = -1;
+        public ImageUri ImageUri => owner.ImageUri;
+        public Image SvgImage { get; set; }
+    }
+
+    /// <summary>A command shown on bars through its links. Property changes reach every link.</summary>
+    public class BarItem : Component
+    {
+        string caption = "", hint = ""; bool enabled = true; Image glyph;
+        BarItemVisibility visibility = BarItemVisibility.Always;
+        public BarItem() { ImageOptions = new BarItemImageOptions(this); }
+        internal readonly List<BarItemLink> Links = new List<BarItemLink>();
+        public BarManager Manager { get; set; }
+        public int Id { get; set; }
+        public string Name { get; set; } = "";
+        public object Tag { get; set; }
+        public BarItemImageOptions ImageOptions { get; }
+        public ImageUri ImageUri { get; } = new ImageUri();
+        public BarItemLinkAlignment Alignment { get; set; }
+        public BarItemPaintStyle PaintStyle { get; set; }
+        public KeyShortcut ItemShortcut { get; set; }
+        public SuperToolTip SuperTip { get; set; }
+        public string Description { get; set; }
+        public Image LargeGlyph { get; set; }
+        public BarItemLink[] LinksArray => Links.ToArray();
+        public string Caption { get => caption; set { caption = value ?? ""; Update(); } }
+        public string Hint { get => hint; set { hint = value ?? ""; Update(); } }
+        public bool Enabled { get => enabled; set { enabled = value; Update(); } }
+        public Image Glyph { get => glyph; set { glyph = value; Update(); } }
+        public BarItemVisibility Visibility { get => visibility; set { visibility = value; Update(); } }
+        public event ItemClickEventHandler ItemClick;
+        public event ItemClickEventHandler ItemPress;
+        void Update() { foreach (var l in Links) ApplyToLink(l); }
+        internal virtual ToolStripItem CreateToolItem(BarItemLink link)
+        {
+            var t = new ToolStripButton { DisplayStyle = ToolStripItemDisplayStyle.ImageAndText };
+            t.Click += (s, e) => PerformClick(link);
+            return t;
+        }
+        internal virtual void ApplyToLink(BarItemLink link)
+        {
+            var t = link.ToolItem;
+            if (t == null) return;
+            t.Text = caption; t.ToolTipText = hint; t.Enabled = enabled; t.Image = glyph;
+            t.Visible = visibility != BarItemVisibility.Never;
+            t.Alignment = Alignment == BarItemLinkAlignment.Right ? ToolStripItemAlignment.Right : ToolStripItemAlignment.Left;
+            if (link.Separator != null) link.Separator.Visible = t.Visible;
+        }
+        /// <summary>Raises ItemPress and ItemClick (also on the manager) as a click on the link does.</summary>
+        public virtual void PerformClick() => PerformClick(Links.FirstOrDefault());
+        internal virtual void PerformClick(BarItemLink link)
+        {
+            if (!enabled) return;
+            var e = new ItemClickEventArgs(this, link);
+            ItemPress?.Invoke(this, e);
+            OnClick(e);
+            ItemClick?.Invoke(this, e);
+            (Manager ?? link?.Bar?.Manager)?.RaiseItemClick(e);
+        }
+        protected virtual void OnClick(ItemClickEventArgs e) { }
+    }
+
+    /// <summary>A push button item; with ButtonStyle Check, a click toggles Down and raises DownChanged.</summary>
+    public class BarButtonItem : BarItem
+    {
+        bool down;
+        public BarButtonItem() { }
+        public BarButtonItem(BarManager manager, string caption) { Caption = caption; manager?.Items.Add(this); }
+        public BarButtonItem(BarManager manager, string caption, int imageIndex) : this(manager, caption) { ImageOptions.ImageIndex = imageIndex; }
+        public BarButtonStyle ButtonStyle { get; set; }
+        public bool AllowAllUp { get; set; }
+        public int GroupIndex { get; set; }
+        public PopupMenu DropDownControl { get; set; }
+        public bool ActAsDropDown { get; set; }
+        public event ItemClickEventHandler DownChanged;
+        public bool Down
+        {
+            get => down;
+            set { if (down == value) return; down = value; foreach (var l in Links) if (l.ToolItem is ToolStripButton b) b.Checked = value; DownChanged?.Invoke(this, new ItemClickEventArgs(this, Links.FirstOrDefault())); }
+        }
+        protected override void OnClick(ItemClickEventArgs e)
+        {
+            if (ButtonStyle == BarButtonStyle.Check || ButtonStyle == BarButtonStyle.CheckDropDown) Down = !Down;
+        }
+    }
+
+    public class BarCheckItem : BarItem
+    {
+        bool check;
+        public BarCheckItem() { }
+        public BarCheckItem(BarManager manager, bool check) { this.check = check; manager?.Items.Add(this); }
+        public event ItemClickEventHandler CheckedChanged;
+        public bool Checked
+        {
+            get => check;
+            set { if (check == value) return; check = value; foreach (var l in Links) if (l.ToolItem is ToolStripButton b) b.Checked = value; CheckedChanged?.Invoke(this, new ItemClickEventArgs(this, Links.FirstOrDefault())); }
+        }
+        protected override void OnClick(ItemClickEventArgs e) => Checked = !Checked;
+    }
+
+    /// <summary>A caption-only item (a ToolStripLabel).</summary>
+    public class BarStaticItem : BarItem
+    {
+        public BarStaticItem() { }
+        internal override ToolStripItem CreateToolItem(BarItemLink link)
+        {
+            var t = new ToolStripLabel();
+            t.Click += (s, e) => PerformClick(link);
+            return t;
+        }
+    }
+
+    /// <summary>An item that hosts an editor built from a repository item; EditValue follows the editor.</summary>
+    public class BarEditItem : BarItem
+    {
+        object editValue; int editWidth = 100;
+        public BarEditItem() { }
+        public BarEditItem(BarManager manager, RepositoryItem edit) { Edit = edit; manager?.Items.Add(this); }
+        public RepositoryItem Edit { get; set; }
+        public int EditWidth { get => editWidth; set { editWidth = value; foreach (var l in Links) if (l.ToolItem is ToolStripControlHost h) h.Width = value; } }
+        public event EventHandler EditValueChanged;
+        public object EditValue
+        {
+            get => editValue;
+            set
+            {
+                if (Equals(editValue, value)) return;
+                editValue = value;
+                foreach (var l in Links) if (l.ToolItem is ToolStripControlHost h && h.Control is BaseEdit be && !Equals(be.EditValue, value)) be.EditValue = value;
+                EditValueChanged?.Invoke(this, EventArgs.Empty);
+            }
+        }
+        internal override ToolStripItem CreateToolItem(BarItemLink link)
+        {
+            BaseEdit editor = Edit?.CreateEditor() ?? new TextEdit();
+            editor.EditValue = editValue;
+            editor.Width = editWidth;
+            editor.EditValueChanged += (s, e) => EditValue = editor.EditValue;
+            return new ToolStripControlHost(editor) { Width = editWidth };
+        }
+        internal override void ApplyToLink(BarItemLink link)
+        {
+            var t = link.ToolItem;
+            if (t == null) return;
+            t.ToolTipText = Hint; t.Enabled = Enabled; t.Visible = Visibility != BarItemVisibility.Never;
+            t.Alignment = Alignment == BarItemLinkAlignment.Right ? ToolStripItemAlignment.Right : ToolStripItemAlignment.Left;
+        }
+    }
+
+    /// <summary>A sub-menu item: its links open a drop-down of the items added to it.</summary>
+    public class BarSubItem : BarItem
+    {
+        public BarSubItem() { }
+        public BarSubItem(BarManager manager, string caption) { Caption = caption; manager?.Items.Add(this); }
+        public List<BarItem> SubItems { get; } = new List<BarItem>();
+        public LinksInfo LinksPersistInfo { get; } = new LinksInfo();
+        public void AddItem(BarItem item) => SubItems.Add(item);
+        public void AddItems(BarItem[] items) => SubItems.AddRange(items);
+        internal override ToolStripItem CreateToolItem(BarItemLink link)
+        {
+            var t = new ToolStripDropDownButton();
+            t.DropDownOpening += (s, e) =>
+            {
+                t.DropDownItems.Clear();
+                foreach (var i in SubItems.Concat(LinksPersistInfo.Select(p => p.Item)).Distinct())
+                {
+                    var mi = new ToolStripMenuItem(i.Caption, i.Glyph) { Enabled = i.Enabled, Visible = i.Visibility != BarItemVisibility.Never };
+                    var item = i;
+                    mi.Click += (s2, e2) => item.PerformClick();
+                    t.DropDownItems.Add(mi);
+                }
+            };
+            return t;
+        }
+    }
+
+    /// <summary>A context menu of bar items, shown as a WinForms ContextMenuStrip.</summary>
+    public class PopupMenu : Component
+    {
+        public PopupMenu() { }
+        public PopupMenu(IContainer container) : this() { container?.Add(this); }
+        public BarManager Manager { get; set; }
+        public List<BarItem> Items { get; } = new List<BarItem>();
+        public LinksInfo LinksPersistInfo { get; } = new LinksInfo();
+        public event CancelEventHandler BeforePopup;
+        public event EventHandler CloseUp;
+        public void AddItem(BarItem item) => Items.Add(item);
+        public void AddItems(BarItem[] items) => Items.AddRange(items);
+        public void ShowPopup(Point screenPoint)
+        {
+            var c = new CancelEventArgs(); BeforePopup?.Invoke(this, c);
+            if (c.Cancel) return;
+            var menu = new ContextMenuStrip();
+            foreach (var i in Items.Concat(LinksPersistInfo.Select(p => p.Item)).Distinct())
+            {
+                var mi = new ToolStripMenuItem(i.Caption, i.Glyph) { Enabled = i.Enabled, Visible = i.Visibility != BarItemVisibility.Never };
+                var item = i;
+                mi.Click += (s, e) => item.PerformClick();
+                menu.Items.Add(mi);
+            }
+            menu.Closed += (s, e) => CloseUp?.Invoke(this, EventArgs.Empty);
+            menu.Show(screenPoint);
+        }
+        public void HidePopup() { }
+    }
+}

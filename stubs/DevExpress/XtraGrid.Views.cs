@@ -1,0 +1,1247 @@
+// Stand-in for the DevExpress WinForms suite: DevExpress.XtraGrid.Views (BaseView, ColumnView, GridView and
+// their event args, hit info). Only the members the project's files call. Row handles are positions in the
+// view's filtered and sorted row list; a WinForms DataGridView in virtual mode shows that list.
+using System;
+using System.Collections;
+using System.Collections.Generic;
+using System.ComponentModel;
+using System.Data;
+using System.Drawing;
+using System.Globalization;
+using System.IO;
+using System.Linq;
+using System.Windows.Forms;
+using System.Xml.Linq;
+using DevExpress.Data;
+using DevExpress.Utils;
+using DevExpress.Utils.Drawing;
+using DevExpress.XtraEditors.Repository;
+using DevExpress.XtraGrid.Columns;
+using DevExpress.XtraGrid.Views.Grid;
+using DevExpress.XtraGrid.Views.Grid.ViewInfo;
+
+namespace DevExpress.XtraGrid.Views.Base
+{
+    /// <summary>A view of a grid's data.</summary>
+    public class BaseView : Component, ISupportInitialize
+    {
+        public GridControl GridControl { get; set; }
+        public string Name { get; set; } = "";
+        public object Tag { get; set; }
+        public bool Editable => this is ColumnView cv && cv.OptionsBehavior.Editable && !cv.OptionsBehavior.ReadOnly;
+        public event EventHandler DataSourceChanged;
+        public event EventHandler Layout;
+        public event EventHandler Click;
+        public event EventHandler DoubleClick;
+        public event MouseEventHandler MouseDown;
+        public event MouseEventHandler MouseUp;
+        public event MouseEventHandler MouseMove;
+        public event KeyEventHandler KeyDown;
+        public event KeyEventHandler KeyUp;
+        public event KeyPressEventHandler KeyPress;
+        public event EventHandler AsyncCompleted;
+        public event EventHandler GotFocus;
+        public event EventHandler LostFocus;
+        protected void RaiseDataSourceChanged() => DataSourceChanged?.Invoke(this, EventArgs.Empty);
+        protected void RaiseLayout() => Layout?.Invoke(this, EventArgs.Empty);
+        protected void RaiseClick(EventArgs e) => Click?.Invoke(this, e);
+        protected void RaiseDoubleClick(EventArgs e) => DoubleClick?.Invoke(this, e);
+        protected void RaiseMouseDown(MouseEventArgs e) => MouseDown?.Invoke(this, e);
+        protected void RaiseMouseUp(MouseEventArgs e) => MouseUp?.Invoke(this, e);
+        protected void RaiseMouseMove(MouseEventArgs e) => MouseMove?.Invoke(this, e);
+        protected void RaiseKeyDown(KeyEventArgs e) => KeyDown?.Invoke(this, e);
+        protected void RaiseKeyUp(KeyEventArgs e) => KeyUp?.Invoke(this, e);
+        protected void RaiseKeyPress(KeyPressEventArgs e) => KeyPress?.Invoke(this, e);
+        protected void RaiseAsyncCompleted() => AsyncCompleted?.Invoke(this, EventArgs.Empty);
+        protected void RaiseFocus(bool got) { if (got) GotFocus?.Invoke(this, EventArgs.Empty); else LostFocus?.Invoke(this, EventArgs.Empty); }
+        /// <summary>The grid's data source (or the view's own, for detail views).</summary>
+        public object DataSource => GridControl?.DataSource;
+        internal virtual void AttachTo(GridControl grid) { GridControl = grid; }
+        internal virtual void Detach() { }
+        internal virtual void OnDataSourceChanged() { RaiseDataSourceChanged(); }
+        public virtual void RefreshData() { }
+        public virtual void LayoutChanged() { }
+        public virtual void BeginUpdate() { }
+        public virtual void EndUpdate() { LayoutChanged(); }
+        public void BeginDataUpdate() => BeginUpdate();
+        public void EndDataUpdate() { EndUpdate(); RefreshData(); }
+        public void BeginSort() => BeginUpdate();
+        public void EndSort() => EndUpdate();
+        public void BeginInit() { }
+        public void EndInit() { }
+        public virtual void SaveLayoutToXml(string xmlFile) { }
+        public virtual void RestoreLayoutFromXml(string xmlFile) { }
+        public void SaveLayoutToStream(Stream stream) { }
+        public void RestoreLayoutFromStream(Stream stream) { }
+        public virtual void Invalidate() => GridControl?.Invalidate();
+        public bool IsDesignMode => GridControl != null && GridControl.Site != null && GridControl.Site.DesignMode;
+    }
+
+    /// <summary>A view with columns and rows. Keeps the list-source indices of the shown rows in order.</summary>
+    public class ColumnView : BaseView
+    {
+        internal readonly List<int> rows = new List<int>();
+        internal IList list = new ArrayList();
+        PropertyDescriptorCollection props = new PropertyDescriptorCollection(null);
+        int focused = GridControl.InvalidRowHandle;
+        internal readonly List<int> selected = new List<int>();
+        int lockCount;
+        string activeFilter = "";
+        bool activeFilterEnabled = true;
+        public ColumnView() { Columns = new GridColumnCollection(this); }
+        public ColumnView(GridControl grid) : this() { if (grid != null) GridControl = grid; }
+        public GridColumnCollection Columns { get; }
+        public ColumnViewOptionsBehavior OptionsBehavior { get; } = new ColumnViewOptionsBehavior();
+        public ColumnViewOptionsSelection OptionsSelection { get; } = new ColumnViewOptionsSelection();
+        public ColumnViewOptionsFind OptionsFind { get; } = new ColumnViewOptionsFind();
+        public ViewAppearances Appearance { get; } = new ViewAppearances();
+        public event FocusedRowChangedEventHandler FocusedRowChanged;
+        public event FocusedColumnChangedEventHandler FocusedColumnChanged;
+        public event SelectionChangedEventHandler SelectionChanged;
+        public event CellValueChangedEventHandler CellValueChanged;
+        public event CellValueChangedEventHandler CellValueChanging;
+        public event CustomColumnDisplayTextEventHandler CustomColumnDisplayText;
+        public event CustomColumnSortEventHandler CustomColumnSort;
+        public event RowFilterEventHandler CustomRowFilter;
+        public event EventHandler ColumnFilterChanged;
+        public event EventHandler StartSorting;
+        public event EventHandler EndSorting;
+        public event SubstituteSortInfoEventHandler SubstituteSortInfo;
+        public event EventHandler TopRowChanged;
+        public event EventHandler ShownEditor;
+        public event EventHandler HiddenEditor;
+        public event CancelEventHandler ShowingEditor;
+        public event FilterControlEventHandler FilterEditorCreated;
+        public event InitNewRowEventHandler InitNewRow;
+        public event CustomColumnDataEventHandler CustomUnboundColumnData;
+        public event RowCellCustomDrawEventHandler CustomDrawCell;
+
+        // ---- data ----
+        internal override void AttachTo(GridControl grid) { base.AttachTo(grid); OnDataSourceChanged(); }
+        internal override void OnDataSourceChanged()
+        {
+            ReadList();
+            if (Columns.Count == 0 && OptionsBehavior.AutoPopulateColumns) PopulateColumns();
+            Rebuild(true);
+            RaiseDataSourceChanged();
+            if (DataSource is VirtualServerModeSource) RaiseAsyncCompleted();
+        }
+        IBindingList watched;
+        /// <summary>Rows added, removed or moved in a bound list show at once; a changed row is repainted.</summary>
+        void OnListChanged(object sender, ListChangedEventArgs e)
+        {
+            if (e.ListChangedType == ListChangedType.ItemChanged) { GridControl?.Grid.Invalidate(); return; }
+            if (e.ListChangedType == ListChangedType.PropertyDescriptorAdded || e.ListChangedType == ListChangedType.PropertyDescriptorDeleted || e.ListChangedType == ListChangedType.PropertyDescriptorChanged)
+            { props = ItemProperties(list); return; }
+            Rebuild(false);
+        }
+        void ReadList()
+        {
+            if (watched != null) { watched.ListChanged -= OnListChanged; watched = null; }
+            list = new ArrayList(); props = new PropertyDescriptorCollection(null);
+            var ds = DataSource;
+            if (ds == null) return;
+            if (ds is VirtualServerModeSource vs && vs.Count == 0) vs.Refresh();
+            string member = GridControl?.DataMember ?? "";
+            try
+            {
+                if (ds is VirtualServerModeSource v2) { list = v2.GetList(); props = v2.GetItemProperties(null); return; }
+                object src = ds is DataSet set && member.Length > 0 && set.Tables.Contains(member) ? set.Tables[member] : ds;
+                if (src is IListSource ls) src = ls.GetList();
+                list = src as IList ?? (src is IEnumerable en ? new ArrayList(en.Cast<object>().ToList()) : new ArrayList { src });
+                props = ItemProperties(list);
+                if (list is IBindingList bl) { watched = bl; bl.ListChanged += OnListChanged; }
+            }
+            catch { list = new ArrayList(); }
+        }
+        /// <summary>The fields of the list's items: from ITypedList, the item type, or the first item.</summary>
+        static PropertyDescriptorCollection ItemProperties(IList l)
+        {
+            if (l is ITypedList tl) return tl.GetItemProperties(null);
+            var itemType = l.GetType().GetInterfaces().Where(i => i.IsGenericType && i.GetGenericTypeDefinition() == typeof(IList<>)).Select(i => i.GetGenericArguments()[0]).FirstOrDefault();
+            if (itemType != null && itemType != typeof(object)) return TypeDescriptor.GetProperties(itemType);
+            return l.Count > 0 && l[0] != null ? TypeDescriptor.GetProperties(l[0]) : new PropertyDescriptorCollection(null);
+        }
+        internal Type FieldType(string field)
+        {
+            var p = props.Find(field, true);
+            if (p != null) return Nullable.GetUnderlyingType(p.PropertyType) ?? p.PropertyType;
+            return null;
+        }
+        /// <summary>Adds a column for each field of the data source.</summary>
+        public void PopulateColumns()
+        {
+            BeginUpdate();
+            Columns.Clear();
+            int i = 0;
+            foreach (PropertyDescriptor p in props)
+            {
+                if (typeof(IList).IsAssignableFrom(p.PropertyType) && p.PropertyType != typeof(byte[])) continue;
+                var c = new GridColumn { FieldName = p.Name, Name = "col" + p.Name, Caption = p.DisplayName };
+                Columns.Add(c);
+                c.VisibleIndex = i++;
+            }
+            EndUpdate();
+        }
+        public void PopulateColumns(object dataSource) => PopulateColumns();
+        public override void RefreshData() { ReadList(); Rebuild(false); }
+        public void RefreshRow(int rowHandle) => GridControl?.Grid.InvalidateRow(rowHandle >= 0 && rowHandle < RowCount ? rowHandle : 0);
+        public void InvalidateRow(int rowHandle) => RefreshRow(rowHandle);
+        public override void BeginUpdate() { lockCount++; }
+        bool needResort;
+        public override void EndUpdate()
+        {
+            if (lockCount > 0) lockCount--;
+            if (lockCount != 0) return;
+            if (needResort && GridControl != null) { needResort = false; Rebuild(false); }
+            LayoutChanged();
+        }
+        protected bool IsLocked => lockCount > 0;
+
+        /// <summary>Recomputes the shown rows: filter, then sort; keeps the focused data row where it can.</summary>
+        internal void Rebuild(bool resetFocus)
+        {
+            int prevFocusedSource = focused >= 0 && focused < rows.Count ? rows[focused] : -1;
+            var selSources = selected.Where(h => h >= 0 && h < rows.Count).Select(h => rows[h]).ToList();
+            rows.Clear();
+            HashSet<object> filterRows = FilterMatches();
+            for (int i = 0; i < list.Count; i++)
+            {
+                bool visible = filterRows == null || filterRows.Contains(RowKey(i));
+                if (CustomRowFilter != null)
+                {
+                    var e = new RowFilterEventArgs(i) { Visible = visible };
+                    CustomRowFilter(this, e);
+                    if (e.Handled) visible = e.Visible;
+                }
+                if (visible) rows.Add(i);
+            }
+            SortRows();
+            selected.Clear();
+            foreach (var s in selSources) { int h = rows.IndexOf(s); if (h >= 0) selected.Add(h); }
+            int newFocus = resetFocus || prevFocusedSource < 0 ? (rows.Count > 0 ? 0 : GridControl.InvalidRowHandle) : rows.IndexOf(prevFocusedSource);
+            if (newFocus < 0 && rows.Count > 0) newFocus = Math.Min(Math.Max(focused, 0), rows.Count - 1);
+            if (rows.Count == 0) newFocus = GridControl.InvalidRowHandle;
+            SyncGrid();
+            int prev = focused;
+            focused = newFocus;
+            if (focused >= 0 && !selected.Contains(focused) && !OptionsSelection.MultiSelect) { selected.Clear(); selected.Add(focused); }
+            ShowFocus();
+            if (prev != focused || resetFocus) FocusedRowChanged?.Invoke(this, new FocusedRowChangedEventArgs(prev, focused));
+        }
+        object RowKey(int listIndex) => list[listIndex] is DataRowView drv ? (object)drv.Row : list[listIndex];
+        /// <summary>Rows that pass ActiveFilterString (null: no filter). The criteria is evaluated as a DataView
+        /// expression against a DataTable source.</summary>
+        HashSet<object> FilterMatches()
+        {
+            if (!activeFilterEnabled || string.IsNullOrWhiteSpace(activeFilter)) return null;
+            DataTable table = (list as DataView)?.Table ?? (DataSource as DataTable) ?? (DataSource as DataView)?.Table;
+            if (table == null) return null;
+            try { return new HashSet<object>(table.Select(activeFilter)); } catch { return null; }
+        }
+        void SortRows()
+        {
+            var sortCols = Columns.Cast<GridColumn>().Where(c => c.SortOrder != ColumnSortOrder.None).OrderBy(c => c.SortIndex).ToList();
+            if (sortCols.Count == 0) return;
+            StartSorting?.Invoke(this, EventArgs.Empty);
+            var arr = rows.ToArray();
+            var keyed = arr.Select((r, i) => new { r, i }).ToList();
+            keyed.Sort((a, b) =>
+            {
+                foreach (var c in sortCols)
+                {
+                    int res = CompareRows(c, a.r, b.r);
+                    if (res != 0) return c.SortOrder == ColumnSortOrder.Descending ? -res : res;
+                }
+                return a.i.CompareTo(b.i);
+            });
+            rows.Clear(); rows.AddRange(keyed.Select(k => k.r));
+            EndSorting?.Invoke(this, EventArgs.Empty);
+        }
+        int CompareRows(GridColumn c, int r1, int r2)
+        {
+            object v1 = GetListSourceRowCellValue(r1, c), v2 = GetListSourceRowCellValue(r2, c);
+            if (c.SortMode == ColumnSortMode.Custom && CustomColumnSort != null)
+            {
+                var e = new CustomColumnSortEventArgs(c, v1, v2, r1, r2, c.SortOrder, list[r1], list[r2]);
+                CustomColumnSort(this, e);
+                if (e.Handled) return e.Result;
+            }
+            if (c.SortMode == ColumnSortMode.DisplayText) return string.Compare(GetListSourceDisplayText(r1, c), GetListSourceDisplayText(r2, c), StringComparison.CurrentCulture);
+            return CompareValues(v1, v2);
+        }
+        static int CompareValues(object a, object b)
+        {
+            bool na = a == null || a is DBNull, nb = b == null || b is DBNull;
+            if (na || nb) return na == nb ? 0 : na ? -1 : 1;
+            try { return Comparer.Default.Compare(a, b); } catch { return string.Compare(a.ToString(), b.ToString(), StringComparison.CurrentCulture); }
+        }
+        internal void SortChanged(GridColumn c)
+        {
+            if (IsLocked) { needResort = true; return; }
+            var e = new SubstituteSortInfoEventArgs(Columns.Cast<GridColumn>().Where(x => x.SortOrder != ColumnSortOrder.None).ToList());
+            SubstituteSortInfo?.Invoke(this, e);
+            if (GridControl != null) Rebuild(false);
+        }
+        public void ClearSorting() { BeginUpdate(); foreach (GridColumn c in Columns) c.SortOrder = ColumnSortOrder.None; EndUpdate(); Rebuild(false); }
+        public string ActiveFilterString { get => activeFilter; set { activeFilter = value ?? ""; ColumnFilterChanged?.Invoke(this, EventArgs.Empty); if (GridControl != null) Rebuild(false); } }
+        public bool ActiveFilterEnabled { get => activeFilterEnabled; set { activeFilterEnabled = value; if (GridControl != null && activeFilter.Length > 0) Rebuild(false); } }
+        public Data.Filtering.CriteriaOperator ActiveFilterCriteria { get => Data.Filtering.CriteriaOperator.Parse(activeFilter); set => ActiveFilterString = value?.ToString() ?? ""; }
+        public void ClearColumnsFilter() => ActiveFilterString = "";
+
+        // ---- rows and values ----
+        public int RowCount => rows.Count;
+        public int DataRowCount => rows.Count;
+        public bool IsValidRowHandle(int rowHandle) => rowHandle >= 0 && rowHandle < rows.Count;
+        public bool IsDataRow(int rowHandle) => IsValidRowHandle(rowHandle);
+        public bool IsNewItemRow(int rowHandle) => rowHandle == GridControl.NewItemRowHandle;
+        public int GetDataSourceRowIndex(int rowHandle) => IsValidRowHandle(rowHandle) ? rows[rowHandle] : -1;
+        public int GetRowHandle(int dataSourceIndex) { int h = rows.IndexOf(dataSourceIndex); return h < 0 ? GridControl.InvalidRowHandle : h; }
+        public int GetVisibleIndex(int rowHandle) => IsValidRowHandle(rowHandle) ? rowHandle : -1;
+        public int GetVisibleRowHandle(int visibleIndex) => IsValidRowHandle(visibleIndex) ? visibleIndex : GridControl.InvalidRowHandle;
+        public object GetRow(int rowHandle) => IsValidRowHandle(rowHandle) ? list[rows[rowHandle]] : null;
+        public DataRow GetDataRow(int rowHandle) => (GetRow(rowHandle) as DataRowView)?.Row;
+        public object GetFocusedRow() => GetRow(focused);
+        public DataRow GetFocusedDataRow() => GetDataRow(focused);
+        public object GetRowCellValue(int rowHandle, GridColumn column) => IsValidRowHandle(rowHandle) ? GetListSourceRowCellValue(rows[rowHandle], column) : null;
+        public object GetRowCellValue(int rowHandle, string fieldName) => GetRowCellValue(rowHandle, Columns.ColumnByFieldName(fieldName) ?? new GridColumn { FieldName = fieldName });
+        public object GetFocusedRowCellValue(GridColumn column) => GetRowCellValue(focused, column);
+        public object GetFocusedRowCellValue(string fieldName) => GetRowCellValue(focused, fieldName);
+        public string GetRowCellDisplayText(int rowHandle, GridColumn column) => IsValidRowHandle(rowHandle) ? GetListSourceDisplayText(rows[rowHandle], column) : "";
+        public string GetRowCellDisplayText(int rowHandle, string fieldName) => GetRowCellDisplayText(rowHandle, Columns.ColumnByFieldName(fieldName));
+        public string GetFocusedDisplayText() => FocusedColumn == null ? "" : GetRowCellDisplayText(focused, FocusedColumn);
+        public object GetListSourceRowCellValue(int listSourceRowIndex, GridColumn column)
+        {
+            if (column == null || listSourceRowIndex < 0 || listSourceRowIndex >= list.Count) return null;
+            if (column.UnboundType != UnboundColumnType.Bound)
+            {
+                var e = new CustomColumnDataEventArgs(column, listSourceRowIndex, null, true, list[listSourceRowIndex]);
+                CustomUnboundColumnData?.Invoke(this, e);
+                return e.Value;
+            }
+            return ReadField(list[listSourceRowIndex], column.FieldName);
+        }
+        public object GetListSourceRowCellValue(int listSourceRowIndex, string fieldName) => GetListSourceRowCellValue(listSourceRowIndex, Columns.ColumnByFieldName(fieldName) ?? new GridColumn { FieldName = fieldName });
+        object ReadField(object item, string field)
+        {
+            if (item == null || string.IsNullOrEmpty(field)) return null;
+            if (item is DataRowView drv) return drv.Row.Table.Columns.Contains(field) ? drv[field] : null;
+            var p = props.Find(field, true) ?? TypeDescriptor.GetProperties(item).Find(field, true);
+            return p?.GetValue(item);
+        }
+        internal string GetListSourceDisplayText(int listIndex, GridColumn column)
+        {
+            object v = GetListSourceRowCellValue(listIndex, column);
+            string text;
+            if (column.ColumnEdit != null) text = column.ColumnEdit.GetDisplayText(v);
+            else if (column.DisplayFormat.FormatType != FormatType.None && !string.IsNullOrEmpty(column.DisplayFormat.FormatString)) text = column.DisplayFormat.GetDisplayText(v);
+            else text = v == null || v is DBNull ? "" : Convert.ToString(v, CultureInfo.CurrentCulture);
+            if (CustomColumnDisplayText != null)
+            {
+                var e = new CustomColumnDisplayTextEventArgs(column, v, text, listIndex, GetRowHandle(listIndex));
+                CustomColumnDisplayText(this, e);
+                text = e.DisplayText;
+            }
+            return text;
+        }
+        /// <summary>Writes a cell of the data source and raises CellValueChanged.</summary>
+        public void SetRowCellValue(int rowHandle, GridColumn column, object value)
+        {
+            if (!IsValidRowHandle(rowHandle) || column == null) return;
+            object item = list[rows[rowHandle]];
+            if (item is DataRowView drv) drv.Row[column.FieldName] = value ?? DBNull.Value;
+            else
+            {
+                var p = props.Find(column.FieldName, true) ?? TypeDescriptor.GetProperties(item).Find(column.FieldName, true);
+                if (p == null || p.IsReadOnly) return;
+                p.SetValue(item, value);
+            }
+            CellValueChanged?.Invoke(this, new CellValueChangedEventArgs(rowHandle, column, value));
+            RefreshRow(rowHandle);
+        }
+        public void SetRowCellValue(int rowHandle, string fieldName, object value) => SetRowCellValue(rowHandle, Columns.ColumnByFieldName(fieldName), value);
+        public void SetFocusedRowCellValue(GridColumn column, object value) => SetRowCellValue(focused, column, value);
+        public void SetFocusedRowCellValue(string fieldName, object value) => SetRowCellValue(focused, fieldName, value);
+        internal void RaiseCellValueChanging(int rowHandle, GridColumn column, object value) => CellValueChanging?.Invoke(this, new CellValueChangedEventArgs(rowHandle, column, value));
+        /// <summary>Removes a row from a DataTable or IList source.</summary>
+        public void DeleteRow(int rowHandle)
+        {
+            if (!IsValidRowHandle(rowHandle)) return;
+            object item = list[rows[rowHandle]];
+            if (item is DataRowView drv) drv.Row.Delete(); else if (!list.IsFixedSize) list.RemoveAt(rows[rowHandle]);
+            RefreshData();
+        }
+        public void DeleteSelectedRows() { foreach (var h in GetSelectedRows().OrderByDescending(x => x)) DeleteRow(h); }
+        public void AddNewRow()
+        {
+            if (list is IBindingList bl && bl.AllowNew) bl.AddNew(); else return;
+            RefreshData();
+            FocusedRowHandle = rows.Count - 1;
+            InitNewRow?.Invoke(this, new InitNewRowEventArgs(focused));
+        }
+
+        // ---- focus and selection ----
+        public int FocusedRowHandle
+        {
+            get => focused;
+            set
+            {
+                if (value != GridControl.InvalidRowHandle && !IsValidRowHandle(value)) value = rows.Count > 0 ? Math.Max(0, Math.Min(value, rows.Count - 1)) : GridControl.InvalidRowHandle;
+                if (value == focused) return;
+                int prev = focused;
+                focused = value;
+                if (!OptionsSelection.MultiSelect) { selected.Clear(); if (value >= 0) selected.Add(value); }
+                ShowFocus();
+                FocusedRowChanged?.Invoke(this, new FocusedRowChangedEventArgs(prev, value));
+                if (!OptionsSelection.MultiSelect) SelectionChanged?.Invoke(this, new SelectionChangedEventArgs(CollectionChangeAction.Refresh, value));
+            }
+        }
+        GridColumn focusedColumn;
+        public GridColumn FocusedColumn
+        {
+            get => focusedColumn;
+            set { if (focusedColumn == value) return; var old = focusedColumn; focusedColumn = value; FocusedColumnChanged?.Invoke(this, new FocusedColumnChangedEventArgs(old, value)); }
+        }
+        public bool IsMultiSelect => OptionsSelection.MultiSelect;
+        public int SelectedRowsCount => selected.Count;
+        public int[] GetSelectedRows() => selected.OrderBy(h => h).ToArray();
+        public bool IsRowSelected(int rowHandle) => selected.Contains(rowHandle);
+        public void SelectRow(int rowHandle)
+        {
+            if (!IsValidRowHandle(rowHandle) || selected.Contains(rowHandle)) return;
+            if (!OptionsSelection.MultiSelect) selected.Clear();
+            selected.Add(rowHandle);
+            ShowSelection();
+            SelectionChanged?.Invoke(this, new SelectionChangedEventArgs(CollectionChangeAction.Add, rowHandle));
+        }
+        public void UnselectRow(int rowHandle)
+        {
+            if (!selected.Remove(rowHandle)) return;
+            ShowSelection();
+            SelectionChanged?.Invoke(this, new SelectionChangedEventArgs(CollectionChangeAction.Remove, rowHandle));
+        }
+        public void ClearSelection()
+        {
+            if (selected.Count == 0) return;
+            selected.Clear();
+            ShowSelection();
+            SelectionChanged?.Invoke(this, new SelectionChangedEventArgs(CollectionChangeAction.Refresh, GridControl.InvalidRowHandle));
+        }
+        public void SelectAll()
+        {
+            if (!OptionsSelection.MultiSelect) return;
+            selected.Clear(); selected.AddRange(Enumerable.Range(0, rows.Count));
+            ShowSelection();
+            SelectionChanged?.Invoke(this, new SelectionChangedEventArgs(CollectionChangeAction.Refresh, GridControl.InvalidRowHandle));
+        }
+        public void SelectRange(int startRowHandle, int endRowHandle)
+        {
+            for (int h = Math.Min(startRowHandle, endRowHandle); h <= Math.Max(startRowHandle, endRowHandle); h++) if (IsValidRowHandle(h) && !selected.Contains(h)) selected.Add(h);
+            ShowSelection();
+            SelectionChanged?.Invoke(this, new SelectionChangedEventArgs(CollectionChangeAction.Refresh, GridControl.InvalidRowHandle));
+        }
+        public void MoveFirst() { if (rows.Count > 0) FocusedRowHandle = 0; }
+        public void MoveLast() { if (rows.Count > 0) FocusedRowHandle = rows.Count - 1; }
+        public void MoveNext() { if (focused + 1 < rows.Count) FocusedRowHandle = focused + 1; }
+        public void MovePrev() { if (focused > 0) FocusedRowHandle = focused - 1; }
+        public void MoveBy(int delta) => FocusedRowHandle = Math.Max(0, Math.Min(rows.Count - 1, focused + delta));
+        public int TopRowIndex
+        {
+            get => GridControl != null && GridControl.Grid.RowCount > 0 ? Math.Max(0, GridControl.Grid.FirstDisplayedScrollingRowIndex) : 0;
+            set { if (GridControl != null && value >= 0 && value < GridControl.Grid.RowCount) { try { GridControl.Grid.FirstDisplayedScrollingRowIndex = value; } catch (InvalidOperationException) { } } }
+        }
+        public void MakeRowVisible(int rowHandle) => MakeRowVisible(rowHandle, false);
+        public void MakeRowVisible(int rowHandle, bool invalidate)
+        {
+            if (GridControl == null || !IsValidRowHandle(rowHandle)) return;
+            var g = GridControl.Grid;
+            if (g.Rows[rowHandle].Displayed) return;
+            try { g.FirstDisplayedScrollingRowIndex = rowHandle; } catch (InvalidOperationException) { }
+        }
+        public bool PostEditor() { GridControl?.Grid.EndEdit(); return true; }
+        public void CloseEditor() { if (GridControl != null && GridControl.Grid.IsCurrentCellInEditMode) { GridControl.Grid.EndEdit(); HiddenEditor?.Invoke(this, EventArgs.Empty); } }
+        public void HideEditor() => CloseEditor();
+        public void ShowEditor()
+        {
+            var c = new CancelEventArgs(); ShowingEditor?.Invoke(this, c);
+            if (!c.Cancel && GridControl != null && Editable) { GridControl.Grid.ReadOnly = false; GridControl.Grid.BeginEdit(true); ShownEditor?.Invoke(this, EventArgs.Empty); }
+        }
+        public bool UpdateCurrentRow() { PostEditor(); return true; }
+        public bool IsEditing => GridControl != null && GridControl.Grid.IsCurrentCellInEditMode;
+
+        // ---- showing it ----
+        internal bool syncing;
+        internal virtual void SyncGrid()
+        {
+            var g = GridControl?.Grid;
+            if (g == null || IsLocked) return;
+            syncing = true;
+            try
+            {
+                var vis = Columns.Cast<GridColumn>().Where(c => c.Visible).OrderBy(c => c.VisibleIndex).ToList();
+                bool same = g.Columns.Count == vis.Count && vis.Select((c, i) => g.Columns[i].Tag == c).All(x => x);
+                if (!same)
+                {
+                    g.RowCount = 0;
+                    g.Columns.Clear();
+                    foreach (var c in vis)
+                    {
+                        DataGridViewColumn dc = c.ColumnType == typeof(bool) || c.ColumnEdit is RepositoryItemCheckEdit ? new DataGridViewCheckBoxColumn() : (DataGridViewColumn)new DataGridViewTextBoxColumn();
+                        dc.Tag = c; dc.Name = c.Name; g.Columns.Add(dc);
+                    }
+                }
+                for (int i = 0; i < vis.Count; i++)
+                {
+                    var c = vis[i]; var dc = g.Columns[i];
+                    dc.HeaderText = c.OptionsColumn.ShowCaption ? c.GetCaption() : "";
+                    dc.Width = Math.Max(c.Width, 5);
+                    dc.ReadOnly = c.ReadOnly || !c.OptionsColumn.AllowEdit;
+                    dc.SortMode = DataGridViewColumnSortMode.Programmatic;
+                    dc.HeaderCell.SortGlyphDirection = c.SortOrder == ColumnSortOrder.Ascending ? SortOrder.Ascending : c.SortOrder == ColumnSortOrder.Descending ? SortOrder.Descending : SortOrder.None;
+                    if (c.AppearanceCell.Options.UseBackColor) dc.DefaultCellStyle.BackColor = c.AppearanceCell.BackColor;
+                    if (c.AppearanceCell.Options.UseForeColor) dc.DefaultCellStyle.ForeColor = c.AppearanceCell.ForeColor;
+                }
+                g.RowCount = rows.Count;
+                ApplyOptions(g);
+                ShowSelection();
+                g.Invalidate();
+            }
+            finally { syncing = false; }
+        }
+        internal virtual void ApplyOptions(DataGridView g)
+        {
+            g.ReadOnly = !Editable;
+            g.MultiSelect = OptionsSelection.MultiSelect;
+        }
+        void ShowFocus()
+        {
+            var g = GridControl?.Grid;
+            if (g == null || syncing || IsLocked) return;
+            syncing = true;
+            try
+            {
+                if (focused >= 0 && focused < g.RowCount && g.Columns.Count > 0)
+                {
+                    int col = g.CurrentCell != null ? g.CurrentCell.ColumnIndex : g.Columns.Cast<DataGridViewColumn>().First(c => c.Visible).Index;
+                    if (g.CurrentCell == null || g.CurrentCell.RowIndex != focused) g.CurrentCell = g.Rows[focused].Cells[col];
+                }
+                ShowSelection();
+            }
+            catch (InvalidOperationException) { }
+            finally { syncing = false; }
+        }
+        void ShowSelection()
+        {
+            var g = GridControl?.Grid;
+            if (g == null || IsLocked) return;
+            bool was = syncing; syncing = true;
+            try
+            {
+                for (int i = 0; i < g.RowCount; i++) { bool s = selected.Contains(i); if (g.Rows[i].Selected != s) g.Rows[i].Selected = s; }
+            }
+            finally { syncing = was; }
+        }
+        internal void UserFocus(int rowHandle) { if (!syncing) FocusedRowHandle = rowHandle; }
+        internal void UserSelection(IEnumerable<int> handles)
+        {
+            if (syncing) return;
+            var now = handles.OrderBy(h => h).ToList();
+            if (now.SequenceEqual(selected.OrderBy(h => h))) return;
+            selected.Clear(); selected.AddRange(now);
+            SelectionChanged?.Invoke(this, new SelectionChangedEventArgs(CollectionChangeAction.Refresh, GridControl.InvalidRowHandle));
+        }
+        internal void RaiseTopRowChanged() => TopRowChanged?.Invoke(this, EventArgs.Empty);
+        internal bool RaiseCustomDrawCell(RowCellCustomDrawEventArgs e) { CustomDrawCell?.Invoke(this, e); return e.Handled; }
+        public override void LayoutChanged() { if (!IsLocked) { SyncGrid(); RaiseLayout(); } }
+
+        /// <summary>The width that fits the caption and the longest cell text of a column.</summary>
+        internal int CalcBestWidth(GridColumn c)
+        {
+            var font = GridControl?.Font ?? Control.DefaultFont;
+            int w = TextRenderer.MeasureText(c.GetCaption(), font).Width + 16;
+            int n = BestFitMaxRowCount > 0 ? Math.Min(BestFitMaxRowCount, rows.Count) : rows.Count;
+            for (int i = 0; i < n; i++) w = Math.Max(w, TextRenderer.MeasureText(GetListSourceDisplayText(rows[i], c), font).Width + 8);
+            return w;
+        }
+        public int BestFitMaxRowCount { get; set; } = -1;
+        public void BestFitColumns() { BeginUpdate(); foreach (GridColumn c in Columns) if (c.Visible && !c.OptionsColumn.FixedWidth) c.Width = CalcBestWidth(c); EndUpdate(); }
+        public void BestFitColumns(bool useRowsLimit) => BestFitColumns();
+        /// <summary>Columns with Visible set, ordered by VisibleIndex.</summary>
+        public List<GridColumn> VisibleColumns => Columns.Cast<GridColumn>().Where(c => c.Visible).OrderBy(c => c.VisibleIndex).ToList();
+
+        /// <summary>Saves the columns' field, visibility, position, width and sort order.</summary>
+        public override void SaveLayoutToXml(string xmlFile)
+        {
+            var x = new XElement("Layout", new XAttribute("FindPanel", IsFindPanelVisibleCore),
+                new XAttribute("Filter", activeFilter),
+                Columns.Cast<GridColumn>().Select(c => new XElement("Column",
+                    new XAttribute("Name", c.Name ?? ""), new XAttribute("FieldName", c.FieldName), new XAttribute("VisibleIndex", c.VisibleIndex),
+                    new XAttribute("Width", c.Width), new XAttribute("SortOrder", (int)c.SortOrder), new XAttribute("SortIndex", c.SortIndex))));
+            x.Save(xmlFile);
+        }
+        /// <summary>Applies a layout written by SaveLayoutToXml to the columns that have the same field.</summary>
+        public override void RestoreLayoutFromXml(string xmlFile)
+        {
+            var x = XElement.Load(xmlFile);
+            BeginUpdate();
+            try
+            {
+                foreach (var e in x.Elements("Column"))
+                {
+                    var c = Columns.ColumnByFieldName((string)e.Attribute("FieldName")) ?? Columns.ColumnByName((string)e.Attribute("Name"));
+                    if (c == null) continue;
+                    c.VisibleIndex = (int)e.Attribute("VisibleIndex");
+                    c.Width = (int)e.Attribute("Width");
+                    c.SortIndex = (int)e.Attribute("SortIndex");
+                    c.SortOrder = (ColumnSortOrder)(int)e.Attribute("SortOrder");
+                }
+                IsFindPanelVisibleCore = (bool?)x.Attribute("FindPanel") ?? false;
+                activeFilter = (string)x.Attribute("Filter") ?? "";
+            }
+            finally { EndUpdate(); }
+            Rebuild(false);
+        }
+        internal bool IsFindPanelVisibleCore { get; set; }
+        internal void ExportToText(string path, string sep)
+        {
+            var cols = VisibleColumns;
+            using (var w = new StreamWriter(path))
+            {
+                w.WriteLine(string.Join(sep, cols.Select(c => Quote(c.GetCaption(), sep))));
+                for (int h = 0; h < rows.Count; h++) w.WriteLine(string.Join(sep, cols.Select(c => Quote(GetRowCellDisplayText(h, c), sep))));
+            }
+        }
+        static string Quote(string s, string sep) => s.Contains(sep) || s.Contains("\"") ? "\"" + s.Replace("\"", "\"\"") + "\"" : s;
+        internal void ExportToHtml(string path)
+        {
+            var cols = VisibleColumns;
+            using (var w = new StreamWriter(path))
+            {
+                w.Write("<table><tr>"); foreach (var c in cols) w.Write("<th>" + System.Net.WebUtility.HtmlEncode(c.GetCaption()) + "</th>"); w.WriteLine("</tr>");
+                for (int h = 0; h < rows.Count; h++) { w.Write("<tr>"); foreach (var c in cols) w.Write("<td>" + System.Net.WebUtility.HtmlEncode(GetRowCellDisplayText(h, c)) + "</td>"); w.WriteLine("</tr>"); }
+                w.WriteLine("</table>");
+            }
+        }
+        public void ExportToXlsx(string path) => ExportToText(path, ",");
+        public void ExportToCsv(string path) => ExportToText(path, ",");
+    }
+
+    public class ColumnViewOptionsBehavior
+    {
+        public bool Editable { get; set; } = true;
+        public bool ReadOnly { get; set; }
+        public DefaultBoolean AllowAddRows { get; set; }
+        public DefaultBoolean AllowDeleteRows { get; set; }
+        public DefaultBoolean AllowFixedGroups { get; set; }
+        public DefaultBoolean AllowPartialGroups { get; set; }
+        public bool AutoPopulateColumns { get; set; } = true;
+        public bool AutoSelectAllInEditor { get; set; } = true;
+        public bool AllowIncrementalSearch { get; set; }
+        public bool ImmediateUpdateRowPosition { get; set; } = true;
+        public EditorShowMode EditorShowMode { get; set; }
+        public bool AutoExpandAllGroups { get; set; }
+        public bool AllowSortAnimation { get; set; }
+    }
+    public enum EditorShowMode { Default = 0, MouseDown, MouseUp, Click, MouseDownFocused }
+
+    public class ColumnViewOptionsSelection
+    {
+        public bool MultiSelect { get; set; }
+        public bool EnableAppearanceFocusedRow { get; set; } = true;
+        public bool EnableAppearanceFocusedCell { get; set; } = true;
+        public bool EnableAppearanceHideSelection { get; set; } = true;
+        public bool UseIndicatorForSelection { get; set; } = true;
+        public GridMultiSelectMode MultiSelectMode { get; set; }
+        public bool InvertSelection { get; set; }
+    }
+
+    public class ColumnViewOptionsFind
+    {
+        public bool AlwaysVisible { get; set; }
+        public bool AllowFindPanel { get; set; } = true;
+        public bool ShowCloseButton { get; set; } = true;
+        public FindMode FindMode { get; set; }
+        public int FindDelay { get; set; } = 1000;
+    }
+    public enum FindMode { Default = 0, Always, FindClick }
+
+    public class ViewAppearances
+    {
+        public AppearanceObject Row { get; } = new AppearanceObject();
+        public AppearanceObject OddRow { get; } = new AppearanceObject();
+        public AppearanceObject EvenRow { get; } = new AppearanceObject();
+        public AppearanceObject FocusedRow { get; } = new AppearanceObject();
+        public AppearanceObject FocusedCell { get; } = new AppearanceObject();
+        public AppearanceObject SelectedRow { get; } = new AppearanceObject();
+        public AppearanceObject HeaderPanel { get; } = new AppearanceObject();
+        public AppearanceObject Empty { get; } = new AppearanceObject();
+        public AppearanceObject GroupRow { get; } = new AppearanceObject();
+        public AppearanceObject FooterPanel { get; } = new AppearanceObject();
+        public AppearanceObject HideSelectionRow { get; } = new AppearanceObject();
+        public AppearanceObject Preview { get; } = new AppearanceObject();
+    }
+
+    public class FocusedRowChangedEventArgs : EventArgs
+    {
+        public FocusedRowChangedEventArgs(int prevFocusedRowHandle, int focusedRowHandle) { PrevFocusedRowHandle = prevFocusedRowHandle; FocusedRowHandle = focusedRowHandle; }
+        public int PrevFocusedRowHandle { get; }
+        public int FocusedRowHandle { get; }
+    }
+    public delegate void FocusedRowChangedEventHandler(object sender, FocusedRowChangedEventArgs e);
+
+    public class FocusedColumnChangedEventArgs : EventArgs
+    {
+        public FocusedColumnChangedEventArgs(GridColumn prev, GridColumn focused) { PrevFocusedColumn = prev; FocusedColumn = focused; }
+        public GridColumn PrevFocusedColumn { get; }
+        public GridColumn FocusedColumn { get; }
+    }
+    public delegate void FocusedColumnChangedEventHandler(object sender, FocusedColumnChangedEventArgs e);
+
+    public class CellValueChangedEventArgs : EventArgs
+    {
+        public CellValueChangedEventArgs(int rowHandle, GridColumn column, object value) { RowHandle = rowHandle; Column = column; Value = value; }
+        public int RowHandle { get; }
+        public GridColumn Column { get; }
+        public object Value { get; }
+    }
+    public delegate void CellValueChangedEventHandler(object sender, CellValueChangedEventArgs e);
+
+    public class CustomColumnDisplayTextEventArgs : EventArgs
+    {
+        public CustomColumnDisplayTextEventArgs(GridColumn column, object value, string displayText, int listSourceRowIndex, int rowHandle)
+        { Column = column; Value = value; DisplayText = displayText; ListSourceRowIndex = listSourceRowIndex; GroupRowHandle = rowHandle; }
+        public GridColumn Column { get; }
+        public object Value { get; }
+        public string DisplayText { get; set; }
+        public int ListSourceRowIndex { get; }
+        public int GroupRowHandle { get; }
+        public bool IsForGroupRow => false;
+    }
+    public delegate void CustomColumnDisplayTextEventHandler(object sender, CustomColumnDisplayTextEventArgs e);
+
+    public class CustomColumnSortEventArgs : EventArgs
+    {
+        public CustomColumnSortEventArgs(GridColumn column, object value1, object value2, int listSourceRowIndex1, int listSourceRowIndex2, ColumnSortOrder sortOrder, object row1, object row2)
+        { Column = column; Value1 = value1; Value2 = value2; ListSourceRowIndex1 = listSourceRowIndex1; ListSourceRowIndex2 = listSourceRowIndex2; SortOrder = sortOrder; RowObject1 = row1; RowObject2 = row2; }
+        public GridColumn Column { get; }
+        public object Value1 { get; }
+        public object Value2 { get; }
+        public int ListSourceRowIndex1 { get; }
+        public int ListSourceRowIndex2 { get; }
+        public ColumnSortOrder SortOrder { get; }
+        public object RowObject1 { get; }
+        public object RowObject2 { get; }
+        public int Result { get; set; }
+        public bool Handled { get; set; }
+    }
+    public delegate void CustomColumnSortEventHandler(object sender, CustomColumnSortEventArgs e);
+
+    public class RowFilterEventArgs : EventArgs
+    {
+        public RowFilterEventArgs(int listSourceRow) { ListSourceRow = listSourceRow; }
+        public int ListSourceRow { get; }
+        public bool Visible { get; set; }
+        public bool Handled { get; set; }
+    }
+    public delegate void RowFilterEventHandler(object sender, RowFilterEventArgs e);
+
+    public class CustomColumnDataEventArgs : EventArgs
+    {
+        public CustomColumnDataEventArgs(GridColumn column, int listSourceRowIndex, object value, bool isGetData, object row)
+        { Column = column; ListSourceRowIndex = listSourceRowIndex; Value = value; IsGetData = isGetData; Row = row; }
+        public GridColumn Column { get; }
+        public int ListSourceRowIndex { get; }
+        public object Value { get; set; }
+        public bool IsGetData { get; }
+        public bool IsSetData => !IsGetData;
+        public object Row { get; }
+    }
+    public delegate void CustomColumnDataEventHandler(object sender, CustomColumnDataEventArgs e);
+
+    public class InitNewRowEventArgs : EventArgs
+    {
+        public InitNewRowEventArgs(int rowHandle) { RowHandle = rowHandle; }
+        public int RowHandle { get; }
+    }
+    public delegate void InitNewRowEventHandler(object sender, InitNewRowEventArgs e);
+
+    public class FilterControlEventArgs : EventArgs
+    {
+        public FilterControlEventArgs(Control filterControl) { FilterControl = filterControl; }
+        public Control FilterControl { get; }
+        public bool ShowFilterEditor { get; set; } = true;
+    }
+    public delegate void FilterControlEventHandler(object sender, FilterControlEventArgs e);
+
+    /// <summary>Arguments for painting a cell; DefaultDraw paints the display text with the appearance.</summary>
+    public class RowCellCustomDrawEventArgs : EventArgs
+    {
+        public RowCellCustomDrawEventArgs(GraphicsCache cache, Rectangle bounds, AppearanceObject appearance, int rowHandle, GridColumn column, object cellValue, string displayText)
+        { Cache = cache; Bounds = bounds; Appearance = appearance; RowHandle = rowHandle; Column = column; CellValue = cellValue; DisplayText = displayText; }
+        public GraphicsCache Cache { get; }
+        public Graphics Graphics => Cache.Graphics;
+        public Rectangle Bounds { get; }
+        public AppearanceObject Appearance { get; }
+        public int RowHandle { get; }
+        public GridColumn Column { get; }
+        public object CellValue { get; }
+        public string DisplayText { get; set; }
+        public bool Handled { get; set; }
+        internal Action DefaultPainter;
+        public void DefaultDraw() { if (Handled) return; DefaultPainter?.Invoke(); Handled = true; }
+    }
+    public delegate void RowCellCustomDrawEventHandler(object sender, RowCellCustomDrawEventArgs e);
+
+    public class RowObjectCustomDrawEventArgs : EventArgs
+    {
+        public RowObjectCustomDrawEventArgs(GraphicsCache cache, int rowHandle, Rectangle bounds, AppearanceObject appearance)
+        { Cache = cache; RowHandle = rowHandle; Bounds = bounds; Appearance = appearance; }
+        public GraphicsCache Cache { get; }
+        public Graphics Graphics => Cache.Graphics;
+        public int RowHandle { get; }
+        public Rectangle Bounds { get; }
+        public AppearanceObject Appearance { get; }
+        public bool Handled { get; set; }
+    }
+    public delegate void RowObjectCustomDrawEventHandler(object sender, RowObjectCustomDrawEventArgs e);
+}
+
+namespace DevExpress.XtraGrid.Views.Grid
+{
+    using DevExpress.XtraGrid.Views.Base;
+
+    public enum DrawFocusRectStyle { None = 0, CellFocus, RowFocus, RowFullFocus }
+    public enum NewItemRowPosition { None = 0, Top, Bottom }
+    public enum GridMultiSelectMode { RowSelect = 0, CellSelect, CheckBoxRowSelect }
+    public enum GridMenuType { User = 0, Summary, Column, Group, Row }
+
+    public class GridOptionsView
+    {
+        public bool ShowIndicator { get; set; } = true;
+        public ShowFilterPanelMode ShowFilterPanelMode { get; set; }
+        public bool ShowGroupPanel { get; set; } = true;
+        public bool ShowDetailButtons { get; set; } = true;
+        public bool ShowColumnHeaders { get; set; } = true;
+        public bool ShowFooter { get; set; }
+        public bool ShowAutoFilterRow { get; set; }
+        public bool ShowPreview { get; set; }
+        public bool RowAutoHeight { get; set; }
+        public bool ColumnAutoWidth { get; set; } = true;
+        public bool EnableAppearanceOddRow { get; set; }
+        public bool EnableAppearanceEvenRow { get; set; }
+        public DefaultBoolean ShowVerticalLines { get; set; }
+        public DefaultBoolean ShowHorizontalLines { get; set; }
+        public NewItemRowPosition NewItemRowPosition { get; set; }
+    }
+
+    public class GridOptionsCustomization
+    {
+        public bool AllowGroup { get; set; } = true;
+        public bool AllowColumnMoving { get; set; } = true;
+        public bool AllowColumnResizing { get; set; } = true;
+        public bool AllowQuickHideColumns { get; set; } = true;
+        public bool AllowSort { get; set; } = true;
+        public bool AllowFilter { get; set; } = true;
+    }
+
+    public class GridOptionsMenu
+    {
+        public bool EnableColumnMenu { get; set; } = true;
+        public bool EnableFooterMenu { get; set; } = true;
+        public bool EnableGroupPanelMenu { get; set; } = true;
+    }
+
+    /// <summary>The table view of a grid.</summary>
+    public class GridView : ColumnView
+    {
+        GridControl hooked;
+        int rowHeight = -1;
+        public GridView() { }
+        public GridView(GridControl grid) : base(grid) { }
+        public GridOptionsView OptionsView { get; } = new GridOptionsView();
+        public GridOptionsCustomization OptionsCustomization { get; } = new GridOptionsCustomization();
+        public GridOptionsMenu OptionsMenu { get; } = new GridOptionsMenu();
+        public DrawFocusRectStyle FocusRectStyle { get; set; }
+        public int RowHeight { get => rowHeight; set { rowHeight = value; if (GridControl != null && value > 0) GridControl.Grid.RowTemplate.Height = value; } }
+        public Form CustomizationForm { get; private set; }
+        public int GroupCount => 0;
+        public string PreviewFieldName { get; set; }
+        public event RowClickEventHandler RowClick;
+        public event RowCellClickEventHandler RowCellClick;
+        public event RowStyleEventHandler RowStyle;
+        public event RowCellStyleEventHandler RowCellStyle;
+        public event ColumnHeaderCustomDrawEventHandler CustomDrawColumnHeader;
+        public event RowObjectCustomDrawEventHandler CustomDrawRowPreview;
+        public event RowHeightEventHandler CalcRowHeight;
+        public event RowHeightEventHandler MeasurePreviewHeight;
+        public event CalcPreviewTextEventHandler CalcPreviewText;
+        public event EventHandler EndGrouping;
+        public event EventHandler ColumnPositionChanged;
+        public event EventHandler ColumnWidthChanged;
+        public event PopupMenuShowingEventHandler PopupMenuShowing;
+        public event EventHandler ShowCustomizationForm;
+        public event EventHandler HideCustomizationForm;
+        public event ShowingPopupEditFormEventHandler ShowingPopupEditForm;
+
+        public bool IsFindPanelVisible => IsFindPanelVisibleCore || OptionsFind.AlwaysVisible;
+        public void ShowFindPanel() { IsFindPanelVisibleCore = true; RaiseLayout(); }
+        public void HideFindPanel() { IsFindPanelVisibleCore = false; RaiseLayout(); }
+        public bool IsGroupRow(int rowHandle) => rowHandle < 0 && rowHandle != GridControl.InvalidRowHandle && rowHandle > GridControl.AutoFilterRowHandle;
+        public int GetRowLevel(int rowHandle) => 0;
+        public void ExpandAllGroups() { }
+        public void CollapseAllGroups() { }
+        public Rectangle ViewRect => GridControl == null ? Rectangle.Empty : GridControl.ClientRectangle;
+        public int[] GetSelectedCells() => GetSelectedRows();
+        public void ColumnsCustomization()
+        {
+            var f = new Form { Text = "Customization", Size = new Size(200, 300), StartPosition = FormStartPosition.CenterParent };
+            var lb = new CheckedListBox { Dock = DockStyle.Fill, CheckOnClick = true };
+            foreach (GridColumn c in Columns) if (c.OptionsColumn.ShowInCustomizationForm) lb.Items.Add(c, c.Visible);
+            lb.ItemCheck += (s, e) => ((GridColumn)lb.Items[e.Index]).Visible = e.NewValue == CheckState.Checked;
+            f.Controls.Add(lb);
+            f.FormClosed += (s, e) => { CustomizationForm = null; HideCustomizationForm?.Invoke(this, EventArgs.Empty); };
+            CustomizationForm = f;
+            ShowCustomizationForm?.Invoke(this, EventArgs.Empty);
+            f.Show(GridControl?.FindForm());
+        }
+        public void DestroyCustomization() => CustomizationForm?.Close();
+
+        /// <summary>Which part of the grid lies at a point in grid client coordinates.</summary>
+        public GridHitInfo CalcHitInfo(Point pt)
+        {
+            var hi = new GridHitInfo { HitPoint = pt };
+            var g = GridControl?.Grid;
+            if (g == null) return hi;
+            var h = g.HitTest(pt.X, pt.Y);
+            if (h.ColumnIndex >= 0 && h.ColumnIndex < g.Columns.Count) hi.Column = g.Columns[h.ColumnIndex].Tag as GridColumn;
+            switch (h.Type)
+            {
+                case DataGridViewHitTestType.Cell: hi.HitTest = GridHitTest.RowCell; hi.RowHandle = h.RowIndex; break;
+                case DataGridViewHitTestType.ColumnHeader: hi.HitTest = GridHitTest.Column; break;
+                case DataGridViewHitTestType.RowHeader: hi.HitTest = GridHitTest.RowIndicator; hi.RowHandle = h.RowIndex; break;
+                default: hi.HitTest = GridHitTest.EmptyRow; break;
+            }
+            return hi;
+        }
+        public GridHitInfo CalcHitInfo(int x, int y) => CalcHitInfo(new Point(x, y));
+        public GridViewInfo GetViewInfo() => new GridViewInfo(this);
+
+        internal override void AttachTo(GridControl grid)
+        {
+            if (hooked != grid) Hook(grid);
+            base.AttachTo(grid);
+        }
+        internal override void ApplyOptions(DataGridView g)
+        {
+            base.ApplyOptions(g);
+            g.RowHeadersVisible = OptionsView.ShowIndicator;
+            g.ColumnHeadersVisible = OptionsView.ShowColumnHeaders;
+            g.AllowUserToOrderColumns = OptionsCustomization.AllowColumnMoving;
+            g.AllowUserToResizeColumns = OptionsCustomization.AllowColumnResizing;
+            g.AutoSizeColumnsMode = OptionsView.ColumnAutoWidth ? DataGridViewAutoSizeColumnsMode.Fill : DataGridViewAutoSizeColumnsMode.None;
+            g.CellBorderStyle = OptionsView.ShowVerticalLines == DefaultBoolean.False ? DataGridViewCellBorderStyle.SingleHorizontal : DataGridViewCellBorderStyle.Single;
+            if (rowHeight > 0) g.RowTemplate.Height = rowHeight;
+            g.AlternatingRowsDefaultCellStyle.BackColor = OptionsView.EnableAppearanceOddRow && Appearance.OddRow.Options.UseBackColor ? Appearance.OddRow.BackColor : Color.Empty;
+        }
+        void Hook(GridControl grid)
+        {
+            hooked = grid;
+            var g = grid.Grid;
+            g.CellValueNeeded += (s, e) =>
+            {
+                if (e.RowIndex >= RowCount || !(g.Columns[e.ColumnIndex].Tag is GridColumn c)) return;
+                e.Value = g.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn ? ToBool(GetRowCellValue(e.RowIndex, c)) : (object)GetRowCellDisplayText(e.RowIndex, c);
+            };
+            g.CellValuePushed += (s, e) =>
+            {
+                if (e.RowIndex >= RowCount || !(g.Columns[e.ColumnIndex].Tag is GridColumn c)) return;
+                object v = e.Value;
+                var t = c.ColumnType;
+                if (v is string str && t != typeof(string) && t != typeof(object)) { try { v = str.Length == 0 ? null : Convert.ChangeType(str, t, CultureInfo.CurrentCulture); } catch { return; } }
+                SetRowCellValue(e.RowIndex, c, v);
+            };
+            g.CurrentCellDirtyStateChanged += (s, e) =>
+            {
+                if (!g.IsCurrentCellDirty || g.CurrentCell == null || !(g.Columns[g.CurrentCell.ColumnIndex].Tag is GridColumn c)) return;
+                object nv = g.CurrentCell.EditedFormattedValue;
+                RaiseCellValueChanging(g.CurrentCell.RowIndex, c, nv);
+                if (g.CurrentCell is DataGridViewCheckBoxCell) g.CommitEdit(DataGridViewDataErrorContexts.Commit);
+            };
+            g.CurrentCellChanged += (s, e) =>
+            {
+                if (g.CurrentCell == null) return;
+                FocusedColumn = g.Columns[g.CurrentCell.ColumnIndex].Tag as GridColumn;
+                UserFocus(g.CurrentCell.RowIndex);
+            };
+            g.SelectionChanged += (s, e) => UserSelection(g.SelectedRows.Cast<DataGridViewRow>().Select(r => r.Index));
+            g.CellMouseClick += (s, e) =>
+            {
+                if (e.RowIndex < 0) return;
+                var c = e.ColumnIndex >= 0 ? g.Columns[e.ColumnIndex].Tag as GridColumn : null;
+                RowCellClick?.Invoke(this, new RowCellClickEventArgs(new DXMouseEventArgs(e.Button, e.Clicks, e.X, e.Y, e.Delta), e.RowIndex, c, c == null ? null : GetRowCellValue(e.RowIndex, c)));
+                RowClick?.Invoke(this, new RowClickEventArgs(new DXMouseEventArgs(e.Button, e.Clicks, e.X, e.Y, e.Delta), e.RowIndex) { HitInfo = CalcHitInfo(g.PointToClient(Cursor.Position)) });
+            };
+            g.ColumnHeaderMouseClick += (s, e) =>
+            {
+                if (e.Button != MouseButtons.Left || !(g.Columns[e.ColumnIndex].Tag is GridColumn c)) return;
+                if (!OptionsCustomization.AllowSort || c.OptionsColumn.AllowSort == DefaultBoolean.False) return;
+                var order = c.SortOrder == ColumnSortOrder.Ascending ? ColumnSortOrder.Descending : ColumnSortOrder.Ascending;
+                BeginUpdate();
+                foreach (GridColumn o in Columns) if (o != c) o.SortOrder = ColumnSortOrder.None;
+                EndUpdate();
+                c.SortOrder = order;
+            };
+            g.MouseDown += (s, e) => { RaiseMouseDown(e); grid.RaiseMouse(e, true); };
+            g.MouseUp += (s, e) => { RaiseMouseUp(e); grid.RaiseMouse(e, false); };
+            g.MouseMove += (s, e) => RaiseMouseMove(e);
+            g.Click += (s, e) => RaiseClick(e);
+            g.DoubleClick += (s, e) => RaiseDoubleClick(e);
+            g.KeyDown += (s, e) => RaiseKeyDown(e);
+            g.KeyUp += (s, e) => RaiseKeyUp(e);
+            g.KeyPress += (s, e) => RaiseKeyPress(e);
+            g.GotFocus += (s, e) => RaiseFocus(true);
+            g.LostFocus += (s, e) => RaiseFocus(false);
+            g.Scroll += (s, e) => { if (e.ScrollOrientation == ScrollOrientation.VerticalScroll) RaiseTopRowChanged(); };
+            g.ColumnWidthChanged += (s, e) =>
+            {
+                if (syncing || !(e.Column.Tag is GridColumn c)) return;
+                syncing = true; try { c.Width = e.Column.Width; } finally { syncing = false; }
+                ColumnWidthChanged?.Invoke(this, EventArgs.Empty);
+            };
+            g.ColumnDisplayIndexChanged += (s, e) =>
+            {
+                if (syncing || !(e.Column.Tag is GridColumn c)) return;
+                syncing = true;
+                try { foreach (DataGridViewColumn dc in g.Columns) if (dc.Tag is GridColumn gc) gc.VisibleIndex = dc.DisplayIndex; } finally { syncing = false; }
+                ColumnPositionChanged?.Invoke(this, EventArgs.Empty);
+            };
+            g.RowPrePaint += (s, e) =>
+            {
+                if (RowStyle == null || e.RowIndex >= RowCount) return;
+                var a = new AppearanceObject { BackColor = g.DefaultCellStyle.BackColor, ForeColor = g.DefaultCellStyle.ForeColor, Font = g.Font };
+                var rs = new RowStyleEventArgs(e.RowIndex, a, IsRowSelected(e.RowIndex) ? GridRowCellState.Selected : GridRowCellState.Default);
+                RowStyle(this, rs);
+                var st = g.Rows[e.RowIndex].DefaultCellStyle;
+                if (a.Options.UseBackColor || !a.BackColor.IsEmpty) st.BackColor = a.BackColor;
+                if (!a.ForeColor.IsEmpty) st.ForeColor = a.ForeColor;
+                if (a.Options.UseFont) st.Font = a.Font;
+            };
+            g.CellPainting += (s, e) =>
+            {
+                if (e.RowIndex < 0)
+                {
+                    if (e.ColumnIndex < 0 || CustomDrawColumnHeader == null) return;
+                    var ha = new ColumnHeaderCustomDrawEventArgs(new GraphicsCache(e.Graphics), g.Columns[e.ColumnIndex].Tag as GridColumn, e.CellBounds);
+                    var ev = e;
+                    ha.DefaultPainter = () => ev.Paint(ev.CellBounds, DataGridViewPaintParts.All);
+                    CustomDrawColumnHeader(this, ha);
+                    e.Handled = ha.Handled;
+                    return;
+                }
+                if (e.ColumnIndex < 0 || e.RowIndex >= RowCount || !(g.Columns[e.ColumnIndex].Tag is GridColumn col)) return;
+                var app = new AppearanceObject { BackColor = e.CellStyle.BackColor, ForeColor = e.CellStyle.ForeColor, Font = e.CellStyle.Font };
+                var cs = new RowCellStyleEventArgs(e.RowIndex, col, app);
+                RowCellStyle?.Invoke(this, cs);
+                e.CellStyle.BackColor = app.BackColor; e.CellStyle.ForeColor = app.ForeColor;
+                var args = new RowCellCustomDrawEventArgs(new GraphicsCache(e.Graphics), e.CellBounds, app, e.RowIndex, col, GetRowCellValue(e.RowIndex, col), Convert.ToString(e.FormattedValue));
+                var pe = e;
+                args.DefaultPainter = () => pe.Paint(pe.CellBounds, DataGridViewPaintParts.All);
+                if (RaiseCustomDrawCell(args)) e.Handled = true;
+            };
+            g.RowHeightInfoNeeded += (s, e) =>
+            {
+                if (CalcRowHeight == null || e.RowIndex >= RowCount) return;
+                var a = new RowHeightEventArgs(e.RowIndex, e.Height);
+                CalcRowHeight(this, a);
+                e.Height = Math.Max(a.RowHeight, 2);
+            };
+            g.MouseUp += (s, e) =>
+            {
+                if (e.Button != MouseButtons.Right || PopupMenuShowing == null) return;
+                var hi = CalcHitInfo(e.Location);
+                var menu = new Utils.Menu.DXPopupMenu();
+                var pa = new PopupMenuShowingEventArgs(hi.InColumn ? GridMenuType.Column : hi.InRow ? GridMenuType.Row : GridMenuType.User, menu, e.Location, hi);
+                PopupMenuShowing(this, pa);
+                if (pa.Allow && menu.Items.Count > 0) menu.ShowPopup(g, e.Location);
+            };
+        }
+        static bool ToBool(object v) { try { return v != null && !(v is DBNull) && Convert.ToBoolean(v); } catch { return false; } }
+        internal void RaiseEndGrouping() => EndGrouping?.Invoke(this, EventArgs.Empty);
+        internal void RaisePreview(int rowHandle, ref string text)
+        {
+            var e = new CalcPreviewTextEventArgs(rowHandle, GetDataSourceRowIndex(rowHandle), text);
+            CalcPreviewText?.Invoke(this, e);
+            text = e.PreviewText;
+        }
+    }
+
+    public enum GridRowCellState { Default = 0, Focused = 1, Selected = 2, FocusedAndGridFocused = 4 }
+
+    public class RowClickEventArgs : DXMouseEventArgs
+    {
+        public RowClickEventArgs(DXMouseEventArgs me, int rowHandle) : base(me.Button, me.Clicks, me.X, me.Y, me.Delta) { RowHandle = rowHandle; }
+        public int RowHandle { get; }
+        public GridHitInfo HitInfo { get; set; }
+    }
+    public delegate void RowClickEventHandler(object sender, RowClickEventArgs e);
+
+    public class RowCellClickEventArgs : DXMouseEventArgs
+    {
+        public RowCellClickEventArgs(DXMouseEventArgs me, int rowHandle, GridColumn column, object cellValue) : base(me.Button, me.Clicks, me.X, me.Y, me.Delta)
+        { RowHandle = rowHandle; Column = column; CellValue = cellValue; }
+        public int RowHandle { get; }
+        public GridColumn Column { get; }
+        public object CellValue { get; }
+    }
+    public delegate void RowCellClickEventHandler(object sender, RowCellClickEventArgs e);
+
+    public class RowStyleEventArgs : EventArgs
+    {
+        public RowStyleEventArgs(int rowHandle, AppearanceObject appearance, GridRowCellState state) { RowHandle = rowHandle; Appearance = appearance; State = state; }
+        public int RowHandle { get; }
+        public AppearanceObject Appearance { get; }
+        public GridRowCellState State { get; }
+        public bool HighPriority { get; set; }
+    }
+    public delegate void RowStyleEventHandler(object sender, RowStyleEventArgs e);
+
+    public class RowCellStyleEventArgs : EventArgs
+    {
+        public RowCellStyleEventArgs(int rowHandle, GridColumn column, AppearanceObject appearance) { RowHandle = rowHandle; Column = column; Appearance = appearance; }
+        public int RowHandle { get; }
+        public GridColumn Column { get; }
+        public AppearanceObject Appearance { get; }
+        public GridRowCellState State => GridRowCellState.Default;
+    }
+    public delegate void RowCellStyleEventHandler(object sender, RowCellStyleEventArgs e);
+
+    /// <summary>Arguments for painting a column header; DefaultDraw paints the standard header.</summary>
+    public class ColumnHeaderCustomDrawEventArgs : EventArgs
+    {
+        public ColumnHeaderCustomDrawEventArgs(GraphicsCache cache, GridColumn column, Rectangle bounds) { Cache = cache; Column = column; Bounds = bounds; }
+        public GraphicsCache Cache { get; }
+        public Graphics Graphics => Cache.Graphics;
+        public GridColumn Column { get; }
+        public Rectangle Bounds { get; }
+        public AppearanceObject Appearance { get; } = new AppearanceObject();
+        public bool Handled { get; set; }
+        internal Action DefaultPainter;
+        public void DefaultDraw() { if (Handled) return; DefaultPainter?.Invoke(); Handled = true; }
+    }
+    public delegate void ColumnHeaderCustomDrawEventHandler(object sender, ColumnHeaderCustomDrawEventArgs e);
+
+    public class RowHeightEventArgs : EventArgs
+    {
+        public RowHeightEventArgs(int rowHandle, int rowHeight) { RowHandle = rowHandle; RowHeight = rowHeight; }
+        public int RowHandle { get; }
+        public int RowHeight { get; set; }
+    }
+    public delegate void RowHeightEventHandler(object sender, RowHeightEventArgs e);
+
+    public class CalcPreviewTextEventArgs : EventArgs
+    {
+        public CalcPreviewTextEventArgs(int rowHandle, int dataSourceRowIndex, string previewText) { RowHandle = rowHandle; DataSourceRowIndex = dataSourceRowIndex; PreviewText = previewText; }
+        public int RowHandle { get; }
+        public int DataSourceRowIndex { get; }
+        public string PreviewText { get; set; }
+    }
+    public delegate void CalcPreviewTextEventHandler(object sender, CalcPreviewTextEventArgs e);
+
+    public class ColumnEventArgs : EventArgs
+    {
+        public ColumnEventArgs(GridColumn column) { Column = column; }
+        public GridColumn Column { get; }
+    }
+    public delegate void ColumnEventHandler(object sender, ColumnEventArgs e);
+
+    public class ShowingPopupEditFormEventArgs : CancelEventArgs
+    {
+        public ShowingPopupEditFormEventArgs(Form editForm, int rowHandle) { EditForm = editForm; RowHandle = rowHandle; }
+        public Form EditForm { get; }
+        public int RowHandle { get; }
+    }
+    public delegate void ShowingPopupEditFormEventHandler(object sender, ShowingPopupEditFormEventArgs e);
+
+    public class PopupMenuShowingEventArgs : EventArgs
+    {
+        public PopupMenuShowingEventArgs(GridMenuType menuType, Utils.Menu.DXPopupMenu menu, Point point, GridHitInfo hitInfo)
+        { MenuType = menuType; Menu = menu; Point = point; HitInfo = hitInfo; }
+        public GridMenuType MenuType { get; }
+        public Utils.Menu.DXPopupMenu Menu { get; }
+        public Point Point { get; }
+        public GridHitInfo HitInfo { get; }
+        public bool Allow { get; set; } = true;
+    }
+    public delegate void PopupMenuShowingEventHandler(object sender, PopupMenuShowingEventArgs e);
+}
+
+namespace DevExpress.XtraGrid.Views.Grid.ViewInfo
+{
+    public enum GridHitTest { None = 0, Column, ColumnEdge, RowCell, Row, RowIndicator, EmptyRow, GroupPanel, FilterPanel, Footer }
+
+    /// <summary>What lies under a point of a grid view.</summary>
+    public class GridHitInfo
+    {
+        public GridHitTest HitTest { get; set; }
+        public Point HitPoint { get; set; }
+        public int RowHandle { get; set; } = GridControl.InvalidRowHandle;
+        public GridColumn Column { get; set; }
+        public bool InRowCell => HitTest == GridHitTest.RowCell;
+        public bool InRow => HitTest == GridHitTest.RowCell || HitTest == GridHitTest.Row || HitTest == GridHitTest.RowIndicator;
+        public bool InDataRow => InRow && RowHandle >= 0;
+        public bool InColumn => HitTest == GridHitTest.Column;
+        public bool InColumnPanel => HitTest == GridHitTest.Column || HitTest == GridHitTest.ColumnEdge;
+        public bool InGroupRow => false;
+        public bool InFilterPanel => HitTest == GridHitTest.FilterPanel;
+        public bool IsValid => HitTest != GridHitTest.None;
+    }
+
+    public class GridColumnInfoArgs
+    {
+        public GridColumn Column { get; set; }
+        public Rectangle Bounds { get; set; }
+    }
+
+    /// <summary>Layout of a grid view: the header cells with their bounds (an indicator cell first when shown).</summary>
+    public class GridViewInfo
+    {
+        public GridViewInfo(GridView view)
+        {
+            var g = view.GridControl?.Grid;
+            ColumnsInfo = new List<GridColumnInfoArgs>();
+            if (g == null) return;
+            int x = 0;
+            if (g.RowHeadersVisible) { ColumnsInfo.Add(new GridColumnInfoArgs { Bounds = new Rectangle(0, 0, g.RowHeadersWidth, g.ColumnHeadersHeight) }); x = g.RowHeadersWidth; }
+            foreach (DataGridViewColumn c in g.Columns.Cast<DataGridViewColumn>().OrderBy(c => c.DisplayIndex))
+            {
+                if (!c.Visible) continue;
+                ColumnsInfo.Add(new GridColumnInfoArgs { Column = c.Tag as GridColumn, Bounds = new Rectangle(x, 0, c.Width, g.ColumnHeadersHeight) });
+                x += c.Width;
+            }
+            ViewRects = new GridViewRects { Client = g.ClientRectangle };
+        }
+        public List<GridColumnInfoArgs> ColumnsInfo { get; }
+        public GridViewRects ViewRects { get; }
+    }
+    public class GridViewRects { public Rectangle Client { get; set; } }
+}
+
+namespace DevExpress.XtraGrid.Views.Layout
+{
+    /// <summary>A card-style view; shown as the table view here.</summary>
+    public class LayoutView : Grid.GridView
+    {
+        public LayoutView() { }
+        public LayoutView(GridControl grid) : base(grid) { }
+    }
+}
+
+namespace DevExpress.XtraGrid.Menu
+{
+    /// <summary>The popup menu of a grid view.</summary>
+    public class GridViewMenu : Utils.Menu.DXPopupMenu
+    {
+        public GridViewMenu(Views.Grid.GridView view) { View = view; }
+        public Views.Grid.GridView View { get; }
+    }
+}

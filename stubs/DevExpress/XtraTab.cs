@@ -1,0 +1,124 @@
+// Stand-in for the DevExpress WinForms suite: DevExpress.XtraTab (tab control and pages).
+// Only the members the project's files call; built on the WinForms TabControl, a hidden page
+// (PageVisible = False) is taken off the strip and put back in its place when shown.
+using System;
+using System.Collections;
+using System.Collections.Generic;
+using System.ComponentModel;
+using System.Drawing;
+using System.Linq;
+using System.Windows.Forms;
+using DevExpress.Utils;
+
+namespace DevExpress.XtraTab
+{
+    public class TabPageChangedEventArgs : EventArgs
+    {
+        public TabPageChangedEventArgs(XtraTabPage prevPage, XtraTabPage page) { PrevPage = prevPage; Page = page; }
+        public XtraTabPage PrevPage { get; }
+        public XtraTabPage Page { get; }
+    }
+    public delegate void TabPageChangedEventHandler(object sender, TabPageChangedEventArgs e);
+
+    public class TabPageChangingEventArgs : TabPageChangedEventArgs
+    {
+        public TabPageChangingEventArgs(XtraTabPage prevPage, XtraTabPage page) : base(prevPage, page) { }
+        public bool Cancel { get; set; }
+    }
+    public delegate void TabPageChangingEventHandler(object sender, TabPageChangingEventArgs e);
+
+    /// <summary>A page of an XtraTabControl.</summary>
+    public class XtraTabPage : TabPage
+    {
+        bool pageVisible = true;
+        public XtraTabPage() { }
+        public XtraTabPage(string text) : base(text) { }
+        internal XtraTabControl Owner;
+        public bool PageVisible { get => pageVisible; set { pageVisible = value; Owner?.SyncPages(); } }
+        public bool PageEnabled { get; set; } = true;
+        public Image Image { get; set; }
+        public AppearanceObject Appearance { get; } = new AppearanceObject();
+        public XtraTabControl TabControl => Owner;
+    }
+
+    public class XtraTabPageCollection : IEnumerable<XtraTabPage>, IEnumerable
+    {
+        readonly XtraTabControl owner;
+        internal readonly List<XtraTabPage> list = new List<XtraTabPage>();
+        internal XtraTabPageCollection(XtraTabControl owner) { this.owner = owner; }
+        public int Count => list.Count;
+        public XtraTabPage this[int index] => list[index];
+        public XtraTabPage Add() { var p = new XtraTabPage(); Add(p); return p; }
+        public XtraTabPage Add(string text) { var p = new XtraTabPage(text); Add(p); return p; }
+        public void Add(XtraTabPage page) { Insert(list.Count, page); }
+        public void Insert(int index, XtraTabPage page) { page.Owner = owner; list.Insert(index, page); owner.SyncPages(); }
+        public void AddRange(XtraTabPage[] pages) { foreach (var p in pages) Add(p); }
+        public void Remove(XtraTabPage page) { if (list.Remove(page)) { page.Owner = null; owner.SyncPages(); } }
+        public void RemoveAt(int index) => Remove(list[index]);
+        public void Clear() { foreach (var p in list.ToArray()) Remove(p); }
+        public int IndexOf(XtraTabPage page) => list.IndexOf(page);
+        public bool Contains(XtraTabPage page) => list.Contains(page);
+        public IEnumerator<XtraTabPage> GetEnumerator() => list.GetEnumerator();
+        IEnumerator IEnumerable.GetEnumerator() => list.GetEnumerator();
+    }
+
+    /// <summary>Tabbed pages; SelectedPageChanging may refuse a switch, SelectedPageChanged reports it.</summary>
+    public class XtraTabControl : TabControl
+    {
+        bool syncing;
+        XtraTabPage current;
+        public XtraTabControl() { TabPages = new XtraTabPageCollection(this); }
+        public new XtraTabPageCollection TabPages { get; }
+        public event TabPageChangedEventHandler SelectedPageChanged;
+        public event TabPageChangingEventHandler SelectedPageChanging;
+        public DefaultBoolean ShowTabHeader { get; set; }
+        public XtraTabPage SelectedTabPage
+        {
+            get => current;
+            set { if (value != null && value.PageVisible && TabPages.Contains(value)) base.SelectedTab = value; }
+        }
+        public int SelectedTabPageIndex
+        {
+            get => current == null ? -1 : TabPages.IndexOf(current);
+            set { if (value >= 0 && value < TabPages.Count) SelectedTabPage = TabPages[value]; }
+        }
+        internal void SyncPages()
+        {
+            syncing = true;
+            try
+            {
+                var shown = TabPages.list.Where(p => p.PageVisible).ToList();
+                foreach (TabPage p in base.TabPages.Cast<TabPage>().ToList()) if (!shown.Contains(p)) base.TabPages.Remove(p);
+                for (int i = 0; i < shown.Count; i++)
+                {
+                    int at = base.TabPages.IndexOf(shown[i]);
+                    if (at == i) continue;
+                    if (at >= 0) base.TabPages.Remove(shown[i]);
+                    base.TabPages.Insert(i, shown[i]);
+                }
+            }
+            finally { syncing = false; }
+            Changed();
+        }
+        protected override void OnSelecting(TabControlCancelEventArgs e)
+        {
+            base.OnSelecting(e);
+            if (syncing || e.TabPage == current) return;
+            var a = new TabPageChangingEventArgs(current, e.TabPage as XtraTabPage);
+            SelectedPageChanging?.Invoke(this, a);
+            if (a.Cancel || (a.Page != null && !a.Page.PageEnabled)) e.Cancel = true;
+        }
+        protected override void OnSelectedIndexChanged(EventArgs e)
+        {
+            base.OnSelectedIndexChanged(e);
+            Changed();
+        }
+        void Changed()
+        {
+            var now = base.SelectedTab as XtraTabPage;
+            if (now == current) return;
+            var prev = current; current = now;
+            SelectedPageChanged?.Invoke(this, new TabPageChangedEventArgs(prev, now));
+        }
+    }
+}

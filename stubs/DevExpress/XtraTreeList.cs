@@ -1,0 +1,353 @@
+// Stand-in for the DevExpress WinForms suite: DevExpress.XtraTreeList (TreeList, nodes, columns, selection).
+// Only the members the project's files call. Nodes are shown through a WinForms TreeView; a node's text is
+// its value in the first column.
+using System;
+using System.Collections;
+using System.Collections.Generic;
+using System.ComponentModel;
+using System.Drawing;
+using System.Linq;
+using System.Windows.Forms;
+using DevExpress.Utils;
+using DevExpress.XtraTreeList.Columns;
+using DevExpress.XtraTreeList.Nodes;
+
+namespace DevExpress.XtraTreeList
+{
+    public class TreeListOptionsMenu
+    {
+        public bool ShowExpandCollapseItems { get; set; } = true;
+        public bool EnableColumnMenu { get; set; } = true;
+        public bool EnableFooterMenu { get; set; } = true;
+    }
+    public class TreeListOptionsBehavior
+    {
+        public bool Editable { get; set; } = true;
+        public bool ReadOnly { get; set; }
+        public bool AllowExpandOnDblClick { get; set; } = true;
+    }
+    public class TreeListOptionsSelection
+    {
+        public bool MultiSelect { get; set; }
+        public bool EnableAppearanceFocusedCell { get; set; } = true;
+    }
+    public class TreeListOptionsView
+    {
+        public bool ShowColumns { get; set; } = true;
+        public bool ShowIndicator { get; set; } = true;
+        public bool ShowHorzLines { get; set; } = true;
+        public bool ShowVertLines { get; set; } = true;
+        public bool ShowCheckBoxes { get; set; }
+        public bool ShowRoot { get; set; } = true;
+    }
+
+    public class FocusedNodeChangedEventArgs : EventArgs
+    {
+        public FocusedNodeChangedEventArgs(TreeListNode oldNode, TreeListNode node) { OldNode = oldNode; Node = node; }
+        public TreeListNode OldNode { get; }
+        public TreeListNode Node { get; }
+    }
+    public delegate void FocusedNodeChangedEventHandler(object sender, FocusedNodeChangedEventArgs e);
+
+    public class NodeEventArgs : EventArgs
+    {
+        public NodeEventArgs(TreeListNode node) { Node = node; }
+        public TreeListNode Node { get; }
+    }
+    public delegate void NodeEventHandler(object sender, NodeEventArgs e);
+
+    public class BeforeExpandEventArgs : NodeEventArgs
+    {
+        public BeforeExpandEventArgs(TreeListNode node) : base(node) { }
+        public bool CanExpand { get; set; } = true;
+    }
+    public delegate void BeforeExpandEventHandler(object sender, BeforeExpandEventArgs e);
+
+    /// <summary>What lies under a point of a tree list.</summary>
+    public class TreeListHitInfo
+    {
+        public TreeListNode Node { get; set; }
+        public TreeListColumn Column { get; set; }
+        public HitInfoType HitInfoType { get; set; }
+        public Point MousePoint { get; set; }
+        public bool InRow => Node != null;
+        public bool InRowCell => Node != null;
+    }
+    public enum HitInfoType { None = 0, Cell, Button, StateImage, SelectImage, Empty, Column }
+
+    /// <summary>The selected nodes; changing it marks the nodes in the tree view.</summary>
+    public class TreeListMultiSelection : IEnumerable<TreeListNode>, IEnumerable
+    {
+        readonly TreeList owner;
+        readonly List<TreeListNode> list = new List<TreeListNode>();
+        internal TreeListMultiSelection(TreeList owner) { this.owner = owner; }
+        public int Count => list.Count;
+        public TreeListNode this[int index] => list[index];
+        public void Add(TreeListNode node) { if (node != null && !list.Contains(node)) { if (!owner.OptionsSelection.MultiSelect) list.Clear(); list.Add(node); owner.SelectionChangedCore(); } }
+        public void Remove(TreeListNode node) { if (list.Remove(node)) owner.SelectionChangedCore(); }
+        public void Clear() { if (list.Count == 0) return; list.Clear(); owner.SelectionChangedCore(); }
+        public bool Contains(TreeListNode node) => list.Contains(node);
+        public IEnumerator<TreeListNode> GetEnumerator() => list.GetEnumerator();
+        IEnumerator IEnumerable.GetEnumerator() => list.GetEnumerator();
+    }
+
+    /// <summary>A tree of nodes with column values, shown on a WinForms TreeView.</summary>
+    public class TreeList : Control, ISupportInitialize
+    {
+        internal readonly TreeView View;
+        TreeListNode focused;
+        int nextId;
+        bool loaded, syncing;
+        public TreeList()
+        {
+            View = new TreeView { Dock = DockStyle.Fill, HideSelection = false, FullRowSelect = true };
+            Controls.Add(View);
+            Nodes = new TreeListNodes(this, null);
+            Columns = new TreeListColumnCollection(this);
+            Selection = new TreeListMultiSelection(this);
+            View.AfterSelect += (s, e) => { if (!syncing && e.Node?.Tag is TreeListNode n) { FocusedNode = n; if (!Selection.Contains(n)) { Selection.Clear(); Selection.Add(n); } } };
+            View.BeforeExpand += (s, e) => { if (e.Node.Tag is TreeListNode n) { var a = new BeforeExpandEventArgs(n); BeforeExpand?.Invoke(this, a); e.Cancel = !a.CanExpand; } };
+            View.AfterExpand += (s, e) => { if (e.Node.Tag is TreeListNode n) { n.expanded = true; AfterExpand?.Invoke(this, new NodeEventArgs(n)); } };
+            View.AfterCollapse += (s, e) => { if (e.Node.Tag is TreeListNode n) { n.expanded = false; AfterCollapse?.Invoke(this, new NodeEventArgs(n)); } };
+            View.AfterCheck += (s, e) => { if (!syncing && e.Node.Tag is TreeListNode n) { n.check = e.Node.Checked; AfterCheckNode?.Invoke(this, new NodeEventArgs(n)); } };
+            View.NodeMouseClick += (s, e) => OnClick(new MouseEventArgs(e.Button, e.Clicks, e.X, e.Y, e.Delta));
+            View.NodeMouseDoubleClick += (s, e) => OnDoubleClick(new MouseEventArgs(e.Button, e.Clicks, e.X, e.Y, e.Delta));
+            View.MouseDown += (s, e) => OnMouseDown(e);
+            View.MouseUp += (s, e) => OnMouseUp(e);
+            View.KeyDown += (s, e) => OnKeyDown(e);
+            Size = new Size(200, 200);
+        }
+        public event EventHandler Load;
+        public event FocusedNodeChangedEventHandler FocusedNodeChanged;
+        public event EventHandler SelectionChanged;
+        public event BeforeExpandEventHandler BeforeExpand;
+        public event NodeEventHandler AfterExpand;
+        public event NodeEventHandler AfterCollapse;
+        public event NodeEventHandler AfterCheckNode;
+        public TreeListNodes Nodes { get; }
+        public TreeListColumnCollection Columns { get; }
+        public TreeListMultiSelection Selection { get; }
+        public TreeListOptionsMenu OptionsMenu { get; } = new TreeListOptionsMenu();
+        public TreeListOptionsBehavior OptionsBehavior { get; } = new TreeListOptionsBehavior();
+        public TreeListOptionsSelection OptionsSelection { get; } = new TreeListOptionsSelection();
+        public TreeListOptionsView OptionsView { get; } = new TreeListOptionsView();
+        public object StateImageList { get => View.StateImageList; set => View.StateImageList = value as ImageList; }
+        public object SelectImageList { get => View.ImageList; set => View.ImageList = value as ImageList; }
+        public int RowHeight { get => View.ItemHeight; set { if (value > 0) View.ItemHeight = value; } }
+        public string KeyFieldName { get; set; } = "ID";
+        public string ParentFieldName { get; set; } = "ParentID";
+        public TreeListNode FocusedNode
+        {
+            get => focused;
+            set
+            {
+                if (focused == value) return;
+                var old = focused; focused = value;
+                syncing = true;
+                try { View.SelectedNode = value?.ViewNode; } finally { syncing = false; }
+                FocusedNodeChanged?.Invoke(this, new FocusedNodeChangedEventArgs(old, value));
+            }
+        }
+        internal int NextId() => nextId++;
+        internal void SelectionChangedCore()
+        {
+            foreach (var n in GetNodeList().Cast<TreeListNode>()) if (n.ViewNode != null) n.ViewNode.BackColor = Selection.Contains(n) && OptionsSelection.MultiSelect ? SystemColors.Highlight : Color.Empty;
+            SelectionChanged?.Invoke(this, EventArgs.Empty);
+        }
+        protected override void OnCreateControl() { base.OnCreateControl(); if (!loaded) { loaded = true; Load?.Invoke(this, EventArgs.Empty); } }
+        public void ForceInitialize() { if (!loaded) { loaded = true; Load?.Invoke(this, EventArgs.Empty); } }
+
+        /// <summary>Adds a node under the node with the given id (-1: root). nodeData is an array of column values
+        /// or a single value.</summary>
+        public TreeListNode AppendNode(object nodeData, int parentNodeId) => AppendNode(nodeData, parentNodeId < 0 ? null : FindNodeByID(parentNodeId));
+        public TreeListNode AppendNode(object nodeData, int parentNodeId, object tag) { var n = AppendNode(nodeData, parentNodeId); n.Tag = tag; return n; }
+        public TreeListNode AppendNode(object nodeData, TreeListNode parentNode) => (parentNode == null ? Nodes : parentNode.Nodes).Add(nodeData);
+        public TreeListNode AppendNode(object nodeData, TreeListNode parentNode, object tag) { var n = AppendNode(nodeData, parentNode); n.Tag = tag; return n; }
+        public void DeleteNode(TreeListNode node) => node?.owner?.Remove(node);
+        public void ClearNodes() => Nodes.Clear();
+        public TreeListNode FindNodeByID(int id) => GetNodeList().Cast<TreeListNode>().FirstOrDefault(n => n.Id == id);
+        public TreeListNode FindNodeByFieldValue(string field, object value) => GetNodeList().Cast<TreeListNode>().FirstOrDefault(n => Equals(n.GetValue(field), value));
+        /// <summary>All nodes, parents before children.</summary>
+        public IList GetNodeList()
+        {
+            var l = new List<TreeListNode>();
+            void Walk(TreeListNodes ns) { foreach (TreeListNode n in ns) { l.Add(n); Walk(n.Nodes); } }
+            Walk(Nodes);
+            return l;
+        }
+        public TreeListHitInfo CalcHitInfo(Point pt)
+        {
+            var tn = View.GetNodeAt(pt);
+            return new TreeListHitInfo { Node = tn?.Tag as TreeListNode, MousePoint = pt, HitInfoType = tn == null ? HitInfoType.Empty : HitInfoType.Cell, Column = Columns.Count > 0 ? Columns[0] : null };
+        }
+        public void ExpandAll() => View.ExpandAll();
+        public void CollapseAll() => View.CollapseAll();
+        public void BeginUpdate() => View.BeginUpdate();
+        public void EndUpdate() => View.EndUpdate();
+        public void BeginUnboundLoad() => View.BeginUpdate();
+        public void EndUnboundLoad() => View.EndUpdate();
+        public void BeginInit() { }
+        public void EndInit() { }
+        public void RefreshDataSource() { }
+        internal void SetChecks(bool show) => View.CheckBoxes = show;
+    }
+}
+
+namespace DevExpress.XtraTreeList.Columns
+{
+    public class TreeListColumn
+    {
+        string caption = "";
+        internal TreeList Owner;
+        public string FieldName { get; set; } = "";
+        public string Name { get; set; } = "";
+        public string Caption { get => caption; set => caption = value ?? ""; }
+        public bool Visible { get; set; } = true;
+        public int VisibleIndex { get; set; }
+        public int Width { get; set; } = 75;
+        public int AbsoluteIndex => Owner == null ? -1 : Owner.Columns.IndexOf(this);
+        public object Tag { get; set; }
+        public FormatInfo Format { get; } = new FormatInfo();
+    }
+
+    public class TreeListColumnCollection : IEnumerable<TreeListColumn>, IEnumerable
+    {
+        readonly TreeList owner;
+        readonly List<TreeListColumn> list = new List<TreeListColumn>();
+        internal TreeListColumnCollection(TreeList owner) { this.owner = owner; }
+        public int Count => list.Count;
+        public TreeListColumn this[int index] => list[index];
+        public TreeListColumn this[string fieldName] => list.FirstOrDefault(c => c.FieldName == fieldName);
+        public TreeListColumn Add() { var c = new TreeListColumn { Owner = owner }; list.Add(c); return c; }
+        public void Add(TreeListColumn c) { c.Owner = owner; list.Add(c); }
+        public TreeListColumn AddField(string fieldName) { var c = Add(); c.FieldName = fieldName; c.Caption = fieldName; return c; }
+        public void AddRange(TreeListColumn[] cols) { foreach (var c in cols) Add(c); }
+        public int IndexOf(TreeListColumn c) => list.IndexOf(c);
+        public void Clear() => list.Clear();
+        public IEnumerator<TreeListColumn> GetEnumerator() => list.GetEnumerator();
+        IEnumerator IEnumerable.GetEnumerator() => list.GetEnumerator();
+    }
+}
+
+namespace DevExpress.XtraTreeList.Nodes
+{
+    /// <summary>A node: its column values, child nodes and state.</summary>
+    public class TreeListNode
+    {
+        protected internal TreeListNodes owner;
+        readonly Dictionary<object, object> values = new Dictionary<object, object>();
+        internal bool expanded, check;
+        internal TreeNode ViewNode;
+        public TreeListNode(int id, TreeListNodes owner)
+        {
+            Id = id; this.owner = owner;
+            Nodes = new TreeListNodes(owner?.TreeList, this);
+        }
+        public int Id { get; }
+        public TreeListNodes Nodes { get; }
+        public TreeListNodes Owner => owner;
+        public TreeList TreeList => owner?.TreeList;
+        public TreeListNode ParentNode => owner?.ParentNode;
+        public TreeListNode RootNode { get { var n = this; while (n.ParentNode != null) n = n.ParentNode; return n; } }
+        public object Tag { get; set; }
+        public bool HasChildren => Nodes.Count > 0;
+        public int Level => ParentNode == null ? 0 : ParentNode.Level + 1;
+        public int Index => owner?.IndexOf(this) ?? -1;
+        public bool Visible { get; set; } = true;
+        public int ImageIndex { get; set; } = -1;
+        public int SelectImageIndex { get; set; } = -1;
+        public int StateImageIndex { get; set; } = -1;
+        public bool Expanded
+        {
+            get => expanded;
+            set { expanded = value; if (ViewNode != null) { if (value) ViewNode.Expand(); else ViewNode.Collapse(); } }
+        }
+        public bool Checked { get => check; set { check = value; if (ViewNode != null) ViewNode.Checked = value; } }
+        public CheckState CheckState { get => check ? CheckState.Checked : CheckState.Unchecked; set => Checked = value == CheckState.Checked; }
+        public bool Selected
+        {
+            get => TreeList?.Selection.Contains(this) ?? false;
+            set { var t = TreeList; if (t == null) return; if (value) t.Selection.Add(this); else t.Selection.Remove(this); }
+        }
+        public bool Focused => TreeList?.FocusedNode == this;
+        public TreeListNode FirstNode => Nodes.FirstNode;
+        public TreeListNode LastNode => Nodes.LastNode;
+        public TreeListNode NextNode { get { int i = Index; return owner != null && i + 1 < owner.Count ? owner[i + 1] : null; } }
+        public TreeListNode PrevNode { get { int i = Index; return owner != null && i > 0 ? owner[i - 1] : null; } }
+        /// <summary>Sets a column value (by index, field name or column); the first column is the shown text.</summary>
+        public void SetValue(object column, object value)
+        {
+            values[Key(column)] = value;
+            if (ViewNode != null && IsFirstColumn(column)) ViewNode.Text = Convert.ToString(value);
+        }
+        public object GetValue(object column) => values.TryGetValue(Key(column), out var v) ? v : null;
+        public string GetDisplayText(object column) => Convert.ToString(GetValue(column));
+        public object this[object column] { get => GetValue(column); set => SetValue(column, value); }
+        object Key(object column)
+        {
+            if (column is Columns.TreeListColumn c) return c.AbsoluteIndex >= 0 ? (object)c.AbsoluteIndex : c.FieldName;
+            if (column is string s && TreeList != null) { var col = TreeList.Columns[s]; if (col != null) return col.AbsoluteIndex; }
+            if (column is IConvertible && !(column is string)) return Convert.ToInt32(column);
+            return column;
+        }
+        bool IsFirstColumn(object column) => Equals(Key(column), 0);
+        internal string Text => Convert.ToString(GetValue(0));
+        public void ExpandAll() { Expanded = true; foreach (TreeListNode n in Nodes) n.ExpandAll(); }
+        public void Remove() => owner?.Remove(this);
+        public override string ToString() => Text;
+    }
+
+    /// <summary>Child nodes of a tree list or of a node; adding one adds its TreeNode to the view.</summary>
+    public class TreeListNodes : IEnumerable<TreeListNode>, IEnumerable
+    {
+        readonly List<TreeListNode> list = new List<TreeListNode>();
+        TreeList tree;
+        public TreeListNodes(TreeList treeList) : this(treeList, null) { }
+        internal TreeListNodes(TreeList treeList, TreeListNode parent) { tree = treeList; ParentNode = parent; }
+        public TreeList TreeList => tree ?? ParentNode?.TreeList;
+        public TreeListNode ParentNode { get; }
+        public int Count => list.Count;
+        public TreeListNode this[int index] => list[index];
+        public TreeListNode FirstNode => list.FirstOrDefault();
+        public TreeListNode LastNode => list.LastOrDefault();
+        public int IndexOf(TreeListNode node) => list.IndexOf(node);
+        TreeNodeCollection ViewNodes => ParentNode != null ? ParentNode.ViewNode?.Nodes : TreeList?.View.Nodes;
+        /// <summary>Creates a node from an array of column values (or one value) and adds it.</summary>
+        public TreeListNode Add(object nodeData)
+        {
+            var t = TreeList;
+            var n = new TreeListNode(t?.NextId() ?? list.Count, this);
+            if (nodeData is object[] arr) for (int i = 0; i < arr.Length; i++) n.SetValue(i, arr[i]);
+            else if (nodeData != null) n.SetValue(0, nodeData);
+            Add(n);
+            return n;
+        }
+        /// <summary>Adds an existing node (for example a derived node class) to this collection.</summary>
+        public void Add(TreeListNode node)
+        {
+            if (node.owner != null && node.owner != this) node.owner.Remove(node);
+            node.owner = this;
+            list.Add(node);
+            Show(node);
+        }
+        void Show(TreeListNode node)
+        {
+            var vn = ViewNodes;
+            if (vn == null) return;
+            node.ViewNode = new TreeNode(node.Text) { Tag = node, Checked = node.check };
+            vn.Add(node.ViewNode);
+            foreach (TreeListNode c in node.Nodes) node.Nodes.Show(c);
+            if (node.expanded) node.ViewNode.Expand();
+        }
+        public void Remove(TreeListNode node)
+        {
+            if (!list.Remove(node)) return;
+            node.ViewNode?.Remove();
+            var t = TreeList;
+            if (t != null) { if (t.Selection.Contains(node)) t.Selection.Remove(node); if (t.FocusedNode == node) t.FocusedNode = null; }
+        }
+        public void Clear() { foreach (var n in list.ToArray()) Remove(n); }
+        public IEnumerator<TreeListNode> GetEnumerator() => list.GetEnumerator();
+        IEnumerator IEnumerable.GetEnumerator() => list.GetEnumerator();
+    }
+}

@@ -1,0 +1,202 @@
+// Part of the OleDb stand-in: a SQL Server connection (Provider=SQLOLEDB, SQLNCLI*, MSOLEDBSQL*)
+// opens the local PostgreSQL database that the setting CALIBER_PGSQL names (an environment
+// variable, else an appSettings key of that name): an Npgsql connection string such as
+// "Host=127.0.0.1;Port=55432;Username=postgres;Database=caliber" (stubs/OleDb/start-db.sh starts
+// such a server and prints the line). Without Database there, the program's own database name is
+// used, in lower case. Server, user and password of the program's string are not used.
+using System;
+using System.Collections.Generic;
+using System.Configuration;
+using System.Data.Common;
+using System.Linq;
+using System.Text;
+using Npgsql;
+using NpgsqlTypes;
+
+namespace System.Data.OleDb
+{
+    internal sealed class PostgresBackend : OleDbBackend
+    {
+        public const string Setting = "CALIBER_PGSQL";
+        private readonly NpgsqlConnection _cn;
+
+        public PostgresBackend(string programDatabase, int connectTimeout)
+        {
+            var setting = Environment.GetEnvironmentVariable(Setting);
+            if (string.IsNullOrWhiteSpace(setting)) setting = ConfigurationManager.AppSettings[Setting];
+            if (string.IsNullOrWhiteSpace(setting))
+                throw new OleDbException($"No local database is set: {Setting} (environment variable or appSettings key) must hold an Npgsql connection string, e.g. the one stubs/OleDb/start-db.sh prints.");
+            var b = new NpgsqlConnectionStringBuilder(setting);
+            if (string.IsNullOrEmpty(b.Database) && !string.IsNullOrEmpty(programDatabase)) b.Database = programDatabase.ToLowerInvariant();
+            if (connectTimeout > 0) b.Timeout = Math.Min(connectTimeout, 1024);
+            _cn = new NpgsqlConnection(b.ConnectionString);
+            _cn.Open();
+        }
+
+        public override string Database => _cn.Database;
+        public override string ServerVersion => _cn.ServerVersion;
+        public override bool IsOpen => _cn.State == ConnectionState.Open;
+
+        public override DbTransaction BeginTransaction(IsolationLevel level) =>
+            _cn.BeginTransaction(level == IsolationLevel.Unspecified ? IsolationLevel.ReadCommitted : level);
+
+        public override void ChangeDatabase(string database) => _cn.ChangeDatabase(database);
+
+        public override DbDataReader ExecuteReader(OleDbCommand command, CommandBehavior behavior) =>
+            Build(command, out _).ExecuteReader(behavior & ~(CommandBehavior.CloseConnection | CommandBehavior.SequentialAccess));
+
+        public override int ExecuteNonQuery(OleDbCommand command)
+        {
+            var cmd = Build(command, out var outputs);
+            if (outputs.Count == 0) return cmd.ExecuteNonQuery();
+            using (var r = cmd.ExecuteReader())
+            {
+                if (r.Read()) AssignOutputs(r, outputs);
+                while (r.NextResult()) { }
+                return r.RecordsAffected;
+            }
+        }
+
+        public override object ExecuteScalar(OleDbCommand command)
+        {
+            var cmd = Build(command, out var outputs);
+            using (var r = cmd.ExecuteReader())
+            {
+                if (r.FieldCount == 0 || !r.Read()) return null;
+                var value = r.GetValue(0);
+                AssignOutputs(r, outputs);
+                return value;
+            }
+        }
+
+        public override DataTable GetTables(object[] restrictions)
+        {
+            var tables = new List<(string, string, string, string)>();
+            using (var cmd = new NpgsqlCommand("SELECT table_catalog, table_schema, table_name, table_type FROM information_schema.tables " +
+                                               "WHERE table_schema NOT IN ('pg_catalog', 'information_schema') ORDER BY table_name", _cn))
+            using (var r = cmd.ExecuteReader())
+                while (r.Read()) tables.Add((r.GetString(0), r.GetString(1), r.GetString(2), r.GetString(3) == "VIEW" ? "VIEW" : "TABLE"));
+            return TablesRowset(tables, restrictions);
+        }
+
+        public override void Dispose() => _cn.Dispose();
+
+        /// <summary>The command as Npgsql runs it. OLE DB binds by position: the i-th '?' of a text
+        /// gets the i-th parameter; a text without '?' binds its parameters by name; a stored
+        /// procedure gets its input parameters in order, and its output parameters are read back from
+        /// the first row (the column of the same name, else the next column not taken).</summary>
+        private NpgsqlCommand Build(OleDbCommand c, out List<OleDbParameter> outputs)
+        {
+            var cmd = new NpgsqlCommand { Connection = _cn, CommandTimeout = c.CommandTimeout, Transaction = c.Transaction?.Inner as NpgsqlTransaction };
+            var all = c.Parameters.Cast<OleDbParameter>().ToList();
+            outputs = all.Where(p => p.Direction != ParameterDirection.Input).ToList();
+            var inputs = all.Where(p => p.Direction == ParameterDirection.Input || p.Direction == ParameterDirection.InputOutput).ToList();
+            if (c.CommandType == CommandType.StoredProcedure)
+            {
+                cmd.CommandText = TSqlToPostgres.ProcedureCall(c.CommandText.Trim(), inputs.Select((p, i) => "@p" + i).ToArray());
+                for (int i = 0; i < inputs.Count; i++) cmd.Parameters.Add(ToNpgsql("p" + i, inputs[i]));
+                return cmd;
+            }
+            int marks = 0;
+            cmd.CommandText = ReplaceMarks(TSqlToPostgres.Rewrite(c.CommandText), ref marks);
+            if (marks > 0)
+            {
+                if (marks > inputs.Count) throw new OleDbException("No value given for one or more required parameters.");
+                for (int i = 0; i < marks; i++) cmd.Parameters.Add(ToNpgsql("p" + i, inputs[i]));
+            }
+            else
+                foreach (var p in inputs) cmd.Parameters.Add(ToNpgsql(p.ParameterName.TrimStart('@', ':', '?'), p));
+            return cmd;
+        }
+
+        private static void AssignOutputs(DbDataReader r, List<OleDbParameter> outputs)
+        {
+            var taken = new HashSet<int>();
+            var rest = new List<OleDbParameter>();
+            foreach (var p in outputs)
+            {
+                var name = p.ParameterName.TrimStart('@');
+                int i = r.FieldCount - 1;
+                while (i >= 0 && (taken.Contains(i) || !string.Equals(r.GetName(i), name, StringComparison.OrdinalIgnoreCase))) i--;
+                if (i < 0) { rest.Add(p); continue; }
+                taken.Add(i); p.Value = r.GetValue(i);
+            }
+            int next = 0;
+            foreach (var p in rest)
+            {
+                while (taken.Contains(next)) next++;
+                if (next >= r.FieldCount) break;
+                taken.Add(next); p.Value = r.GetValue(next);
+            }
+        }
+
+        /// <summary>Each '?' outside quotes, brackets and comments becomes @p0, @p1, ...</summary>
+        private static string ReplaceMarks(string sql, ref int count)
+        {
+            var sb = new StringBuilder(sql.Length + 16);
+            for (int i = 0; i < sql.Length; i++)
+            {
+                char ch = sql[i];
+                char close = ch == '\'' ? '\'' : ch == '"' ? '"' : ch == '[' ? ']' : '\0';
+                if (close != '\0')
+                {
+                    int end = sql.IndexOf(close, i + 1);
+                    if (end < 0) end = sql.Length - 1;
+                    sb.Append(sql, i, end - i + 1); i = end;
+                }
+                else if (ch == '-' && i + 1 < sql.Length && sql[i + 1] == '-')
+                {
+                    int end = sql.IndexOf('\n', i); if (end < 0) end = sql.Length - 1;
+                    sb.Append(sql, i, end - i + 1); i = end;
+                }
+                else if (ch == '/' && i + 1 < sql.Length && sql[i + 1] == '*')
+                {
+                    int end = sql.IndexOf("*/", i + 2, StringComparison.Ordinal); end = end < 0 ? sql.Length - 1 : end + 1;
+                    sb.Append(sql, i, end - i + 1); i = end;
+                }
+                else if (ch == '?') sb.Append("@p").Append(count++);
+                else sb.Append(ch);
+            }
+            return sb.ToString();
+        }
+
+        private static NpgsqlParameter ToNpgsql(string name, OleDbParameter p)
+        {
+            var value = p.BoundValue();
+            var t = PgType(p.OleDbType);
+            if (!(value is DBNull))
+            {
+                // The unsigned and one-byte types travel in the next wider signed type.
+                if (t == NpgsqlDbType.Smallint) value = Convert.ToInt16(value);
+                else if (t == NpgsqlDbType.Integer) value = Convert.ToInt32(value);
+                else if (t == NpgsqlDbType.Bigint) value = Convert.ToInt64(value);
+                else if (t == NpgsqlDbType.Numeric) value = Convert.ToDecimal(value);
+            }
+            var np = new NpgsqlParameter { ParameterName = name, Value = value };
+            if (t.HasValue) np.NpgsqlDbType = t.Value;
+            return np;
+        }
+
+        private static NpgsqlDbType? PgType(OleDbType t)
+        {
+            switch (t)
+            {
+                case OleDbType.SmallInt: case OleDbType.TinyInt: case OleDbType.UnsignedTinyInt: return NpgsqlDbType.Smallint;
+                case OleDbType.Integer: case OleDbType.UnsignedSmallInt: return NpgsqlDbType.Integer;
+                case OleDbType.BigInt: case OleDbType.UnsignedInt: return NpgsqlDbType.Bigint;
+                case OleDbType.UnsignedBigInt: case OleDbType.Currency: case OleDbType.Decimal: case OleDbType.Numeric: case OleDbType.VarNumeric: return NpgsqlDbType.Numeric;
+                case OleDbType.Single: return NpgsqlDbType.Real;
+                case OleDbType.Double: return NpgsqlDbType.Double;
+                case OleDbType.Boolean: return NpgsqlDbType.Boolean;
+                case OleDbType.Date: case OleDbType.DBTimeStamp: case OleDbType.Filetime: return NpgsqlDbType.Timestamp;
+                case OleDbType.DBDate: return NpgsqlDbType.Date;
+                case OleDbType.DBTime: return NpgsqlDbType.Time;
+                case OleDbType.Guid: return NpgsqlDbType.Uuid;
+                case OleDbType.Binary: case OleDbType.VarBinary: case OleDbType.LongVarBinary: return NpgsqlDbType.Bytea;
+                case OleDbType.BSTR: case OleDbType.Char: case OleDbType.WChar: case OleDbType.VarChar:
+                case OleDbType.LongVarChar: case OleDbType.VarWChar: case OleDbType.LongVarWChar: return NpgsqlDbType.Text;
+                default: return null;
+            }
+        }
+    }
+}

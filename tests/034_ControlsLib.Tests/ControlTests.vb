@@ -1,0 +1,85 @@
+Imports ControlsLib
+
+' Key filters of the numeric text boxes, the checked list's own check flags, and the tool strip that
+' relays bar clicks to its ToolStripButtons.
+Public Class ControlTests
+
+    Private Class DecimalBox
+        Inherits DecimalTextBox
+        Public Function Press(c As Char) As Boolean
+            Dim e As New KeyPressEventArgs(c)
+            OnKeyPress(e)
+            Return Not e.Handled
+        End Function
+    End Class
+
+    Private Class IntegerBox
+        Inherits IntegerTextBox
+        Public Function Press(c As Char) As Boolean
+            Dim e As New KeyPressEventArgs(c)
+            OnKeyPress(e)
+            Return Not e.Handled
+        End Function
+    End Class
+
+    <Theory>
+    <InlineData("12.3", "4"c, False, True)>
+    <InlineData("12.34", "5"c, False, False)>
+    <InlineData("12.34", "."c, False, False)>
+    <InlineData("12", "."c, False, True)>
+    <InlineData("12", "a"c, False, False)>
+    <InlineData("12", "-"c, False, False)>
+    <InlineData("12", "-"c, True, True)>
+    Public Sub DecimalTextBox_FiltersKeys(text As String, key As Char, allowNegative As Boolean, accepted As Boolean)
+        Dim box As New DecimalBox With {.MaximumDecimalPlaces = 2, .AllowNegative = allowNegative}
+        box.Text = text
+        box.SelectionStart = text.Length
+        Assert.Equal(accepted, box.Press(key))
+    End Sub
+
+    <Fact>
+    Public Sub DecimalTextBox_ReadsItsTextAsDecimal()
+        Dim box As New DecimalBox()
+        box.Text = " 12.50 "
+        Assert.Equal(12.5D, box.DecimalText)
+    End Sub
+
+    <Theory>
+    <InlineData("7"c, True)>
+    <InlineData(ChrW(8), True)>
+    <InlineData("."c, False)>
+    <InlineData(" "c, False)>
+    Public Sub IntegerTextBox_FiltersKeys(key As Char, accepted As Boolean)
+        Assert.Equal(accepted, New IntegerBox().Press(key))
+    End Sub
+
+    <Fact>
+    Public Sub CheckedList_KeepsOneCheckFlagPerItem()
+        Dim clb As New TGCheckedListBox()
+        clb.Items.Add("a", False)
+        clb.Items.Add("b", True)
+        clb.Items.Add("c", True)
+        clb.Items.RemoveAt(1)
+        Assert.Equal({"c"}, clb.CheckedItems().Cast(Of Object)().ToArray())
+        ' a user check reaches the flags through ItemCheck
+        Dim raised As Boolean = False
+        AddHandler clb.ItemCheck, Sub(s, e) raised = (e.Index = 0 AndAlso e.NewValue = CheckState.Checked)
+        DirectCast(clb.Controls(0), CheckedListBox).SetItemChecked(0, True)
+        Assert.True(raised)
+        Assert.Equal({"a", "c"}, clb.CheckedItems().Cast(Of Object)().ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub ToolStrip_BarClickRunsTheButtonsClick()
+        Dim f As New Form()
+        Dim strip As New DJToolStrip(f)
+        Dim clicks As Integer = 0
+        Dim b As New ToolStripButton("Refresh")
+        AddHandler b.Click, Sub() clicks += 1
+        strip.Items.Add(b)
+        f.Controls.Add(strip)
+        Dim bar = strip.Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.OfType(Of ToolStrip)()).Single()
+        bar.Items(0).PerformClick()
+        Assert.Equal(1, clicks)
+    End Sub
+End Class
