@@ -1319,6 +1319,8 @@ Public Class Enums
         ClientContact
         Architectural
         Undefined
+        TenantDueDiligence
+        Loan
     End Enum
 
     ''' <summary>
@@ -1332,6 +1334,7 @@ Public Class Enums
         [New]
         Modified
         Deleted
+        Unknown ' a state none of the others tells
     End Enum
 
     ''' <summary>
@@ -1449,6 +1452,10 @@ Public Class Enums
         Document
         Other = 99
         System ' made by the program itself (alerts), not by a user
+        Site ' the installation as a whole, for records that belong to no one object
+        Tenant
+        Loan
+        ContactList
     End Enum
 
 

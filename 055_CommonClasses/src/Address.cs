@@ -389,7 +389,7 @@ namespace CommonClasses
 
         public AlternateAddress()
         {
-            this.ObjectState = Enums.ObjectStates.Created;
+            this.ObjectState = Enums.ObjectStates.New;
         }
         
         /// <summary>
@@ -480,7 +480,7 @@ namespace CommonClasses
 
             try
             {
-                string sql = "EXEC DeleteObject " + xNullFunctions.iNull((int)Enums.ObjectTypes.ContactAddress) +
+                string sql = "EXEC DeleteObject " + xNullFunctions.iNull((int)Enums.ObjectTypes.ContactAlternateAddress) +
                     ", " + xNullFunctions.iNull(this.AddressID) +
                     ", " + xNullFunctions.iNull(this.UserRefID);
 

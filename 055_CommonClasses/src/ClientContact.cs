@@ -57,9 +57,9 @@ namespace CommonClasses
                 {
                     // dNull() serves as the "no date" sentinel, and only dates after it count as
                     // set.
-                    if (m.StartDate > xNullFunctions.dNull()) 
+                    if (m.StartDate > (DateTime)xNullFunctions.dNull(null)) 
                     {
-                        _return = m.StartDate.ToString("d") + " - " + ((m.EndDate > xNullFunctions.dNull() && m.EndDate > m.StartDate) ? m.EndDate.ToString("d") : "");
+                        _return = m.StartDate.ToString("d") + " - " + ((m.EndDate > (DateTime)xNullFunctions.dNull(null) && m.EndDate > m.StartDate) ? m.EndDate.ToString("d") : "");
                         break;
                     }
                 }
@@ -222,17 +222,17 @@ namespace CommonClasses
             // Each field is read only if its column is present, so partial result sets can build a
             // contact. Missing fields keep their default values.
             if (dr.Table.Columns.Contains("ClientContactID"))
-                ClientContactID = xNullFunctions.iNull(dr["ClientContactID"]);
+                ClientContactID = (int)xNullFunctions.iNull(dr["ClientContactID"]);
             if (dr.Table.Columns.Contains("ClientID"))
-                ClientID = xNullFunctions.iNull(dr["ClientID"]);
+                ClientID = (int)xNullFunctions.iNull(dr["ClientID"]);
             if (dr.Table.Columns.Contains("RefType"))
-                RefType = xNullFunctions.iNull(dr["RefType"]);
+                RefType = (int)xNullFunctions.iNull(dr["RefType"]);
             if (dr.Table.Columns.Contains("RefID"))
-                RefID = xNullFunctions.iNull(dr["RefID"]);
+                RefID = (int)xNullFunctions.iNull(dr["RefID"]);
             if (dr.Table.Columns.Contains("Name"))
                 Name = xNullFunctions.sNull(dr["Name"]);
             if (dr.Table.Columns.Contains("NameOption"))
-                NameOption = xNullFunctions.iNull(dr["NameOption"]);
+                NameOption = (int)xNullFunctions.iNull(dr["NameOption"]);
             if (dr.Table.Columns.Contains("Company"))
                 Company = xNullFunctions.sNull(dr["Company"]);
             if (dr.Table.Columns.Contains("UnitNumber"))
@@ -251,15 +251,15 @@ namespace CommonClasses
                 Address.Country = xNullFunctions.sNull(dr["Country"]);
             
             if (dr.Table.Columns.Contains("AllowAccessWeb"))
-                AllowAccessWeb = xNullFunctions.bNull(dr["AllowAccessWeb"]);
+                AllowAccessWeb = (bool)xNullFunctions.bNull(dr["AllowAccessWeb"]);
             if (dr.Table.Columns.Contains("AllowAccessDesktop"))
-                AllowAccessDesktop = xNullFunctions.bNull(dr["AllowAccessDesktop"]);
+                AllowAccessDesktop = (bool)xNullFunctions.bNull(dr["AllowAccessDesktop"]);
             if (dr.Table.Columns.Contains("AllowAccessMobile"))
-                AllowAccessMobile = xNullFunctions.bNull(dr["AllowAccessMobile"]);
+                AllowAccessMobile = (bool)xNullFunctions.bNull(dr["AllowAccessMobile"]);
             if (dr.Table.Columns.Contains("CredentialsType"))
-                CredentialsType = xNullFunctions.iNull(dr["CredentialsType"]);
+                CredentialsType = (int)xNullFunctions.iNull(dr["CredentialsType"]);
             if (dr.Table.Columns.Contains("LoginID"))
-                LoginID = xNullFunctions.iNull(dr["LoginID"]);
+                LoginID = (int)xNullFunctions.iNull(dr["LoginID"]);
             if (dr.Table.Columns.Contains("Username"))
                 Username = xNullFunctions.sNull(dr["Username"]);
             // The stored password is encrypted, and it is decrypted here on load. LoadDBParameters
@@ -267,15 +267,15 @@ namespace CommonClasses
             if (dr.Table.Columns.Contains("Password"))
                 Password = Encryption.Encryption.DECRYPT64(xNullFunctions.sNull(dr["Password"]));
             if (dr.Table.Columns.Contains("AuthorizedSigner"))
-                AuthorizedSigner = xNullFunctions.bNull(dr["AuthorizedSigner"]);
+                AuthorizedSigner = (bool)xNullFunctions.bNull(dr["AuthorizedSigner"]);
             if (dr.Table.Columns.Contains("InvoiceApprover"))
-                InvoiceApprover = xNullFunctions.bNull(dr["InvoiceApprover"]);
+                InvoiceApprover = (bool)xNullFunctions.bNull(dr["InvoiceApprover"]);
             if (dr.Table.Columns.Contains("SendLetters"))
-                SendLetters = xNullFunctions.bNull(dr["SendLetters"]);
+                SendLetters = (bool)xNullFunctions.bNull(dr["SendLetters"]);
             if (dr.Table.Columns.Contains("Sync"))
-                Sync = xNullFunctions.bNull(dr["Sync"]);
+                Sync = (bool)xNullFunctions.bNull(dr["Sync"]);
             if (dr.Table.Columns.Contains("DefaultSigner"))
-                DefaultSigner = xNullFunctions.bNull(dr["DefaultSigner"]);
+                DefaultSigner = (bool)xNullFunctions.bNull(dr["DefaultSigner"]);
             if (dr.Table.Columns.Contains("ClientName"))
                 ClientName = xNullFunctions.sNull(dr["ClientName"]);
         }
@@ -494,7 +494,7 @@ namespace CommonClasses
                 string term = "";
                 // An end date at or before the sentinel means there is no expiry. A past end date
                 // shows as EXPIRED and hides the dates.
-                if (m.EndDate <= xNullFunctions.dNull())
+                if (m.EndDate <= (DateTime)xNullFunctions.dNull(null))
                 {
                     term = m.StartDate.ToString("d") + "-[no expiration]";
                 }
@@ -604,7 +604,7 @@ namespace CommonClasses
                     // parameter must stay last in LoadDBParameters. An existing ClientContactID is
                     // never overwritten by it.
                     if (ClientContactID <= 0)
-                        ClientContactID = xNullFunctions.iNull(prms[prms.Length - 1].Value);
+                        ClientContactID = (int)xNullFunctions.iNull(prms[prms.Length - 1].Value);
 
                     // Images, memberships, notes, documents and children are saved only after the
                     // main row exists, because each of them needs ClientContactID. Their failures
@@ -624,8 +624,8 @@ namespace CommonClasses
                             , BuildParam.BuildParam(OleDbType.Integer, ClientContactID, "@ClientContactID", ParameterDirection.Input)
                             , BuildParam.BuildParam(OleDbType.Integer, m.ContactGroupID, "@ContactGroupID", ParameterDirection.Input)
                             , BuildParam.BuildParam(OleDbType.VarChar, xNullFunctions.sNull(m.Title), "@Title", ParameterDirection.Input)
-                            , BuildParam.BuildParam(OleDbType.DBTimeStamp, m.StartDate > xNullFunctions.dNull() ? (object)m.StartDate : DBNull.Value, "@StartDate", ParameterDirection.Input)
-                            , BuildParam.BuildParam(OleDbType.DBTimeStamp, m.EndDate > xNullFunctions.dNull() ? (object)m.EndDate : DBNull.Value, "@EndDate", ParameterDirection.Input)
+                            , BuildParam.BuildParam(OleDbType.DBTimeStamp, m.StartDate > (DateTime)xNullFunctions.dNull(null) ? (object)m.StartDate : DBNull.Value, "@StartDate", ParameterDirection.Input)
+                            , BuildParam.BuildParam(OleDbType.DBTimeStamp, m.EndDate > (DateTime)xNullFunctions.dNull(null) ? (object)m.EndDate : DBNull.Value, "@EndDate", ParameterDirection.Input)
                             , BuildParam.BuildParam(OleDbType.Integer, cp.User.RefID, "@UserID", ParameterDirection.Input)
                             , BuildParam.BuildParam(OleDbType.Integer, 0, "@Flag", ParameterDirection.Input)
                         };
@@ -648,7 +648,7 @@ namespace CommonClasses
                         // The non-short-circuit | only combines two comparisons here, so its
                         // result is the same as with ||. Documents in any other state are left
                         // alone.
-                        if (doc.State == ObjectStates.New | doc.State == ObjectStates.Changed)
+                        if (doc.State == ObjectStates.New | doc.State == ObjectStates.Modified)
                         {
                             doc.ItemID = ClientContactID;
                             doc.Save(cp, ref eMsg);
@@ -681,7 +681,7 @@ namespace CommonClasses
                                     p.PhoneID = 0;
                                 p.Save(cp, ref eMsg);
                                 break;
-                            case ObjectStates.Changed:
+                            case ObjectStates.Modified:
                                 p.Save(cp, ref eMsg);
                                 break;
                             case ObjectStates.Deleted:
@@ -712,7 +712,7 @@ namespace CommonClasses
                                     e.EmailID = 0;
                                 e.Save(cp, ref eMsg);
                                 break;
-                            case ObjectStates.Changed:
+                            case ObjectStates.Modified:
                                 e.Save(cp, ref eMsg);
                                 break;
                             case ObjectStates.Deleted:
@@ -766,19 +766,19 @@ namespace CommonClasses
         public ClientContactMembership(DataRow dr)
         {
             // These columns are required. A result set without them makes the indexer throw.
-            ID = xNullFunctions.iNull(dr["ID"]);
+            ID = (int)xNullFunctions.iNull(dr["ID"]);
             // Either key column spelling is accepted. The second check tests "ClientContactid" but
             // reads "ClientContactID", so it depends on the DataTable matching column names
             // without regard to case.
             if (dr.Table.Columns.Contains("ContactId"))
-                ClientContactID = xNullFunctions.iNull(dr["ContactId"]);
+                ClientContactID = (int)xNullFunctions.iNull(dr["ContactId"]);
             if (dr.Table.Columns.Contains("ClientContactid"))
-                ClientContactID = xNullFunctions.iNull(dr["ClientContactID"]);
+                ClientContactID = (int)xNullFunctions.iNull(dr["ClientContactID"]);
             ContactGroupName = xNullFunctions.sNull(dr["ContactGroupName"]);
-            ContactGroupID = xNullFunctions.iNull(dr["ContactGroupID"]);
+            ContactGroupID = (int)xNullFunctions.iNull(dr["ContactGroupID"]);
             Title = xNullFunctions.sNull(dr["Title"]);
-            StartDate = xNullFunctions.dNull(dr["StartDate"]);
-            EndDate = xNullFunctions.dNull(dr["EndDate"]);
+            StartDate = (DateTime)xNullFunctions.dNull(dr["StartDate"]);
+            EndDate = (DateTime)xNullFunctions.dNull(dr["EndDate"]);
         }
     }
 }

@@ -701,8 +701,8 @@ namespace CommonClasses
                 foreach(FamilyMember fm in FamilyMembers) {
                     fm.ContactID = ContactID;
                     switch (fm.State) {
-                        case ObjectStates.Added:
-                        case ObjectStates.Updated:
+                        case ObjectStates.New:
+                        case ObjectStates.Modified:
                             // Child save and delete results are not checked, so one failing child
                             // does not stop the others or make Save return false.
                             fm.Save(cp, ref eMsg);
@@ -729,8 +729,8 @@ namespace CommonClasses
                     p.ContactID = ContactID;
                     switch (p.State)
                     {
-                        case ObjectStates.Added:
-                        case ObjectStates.Updated:
+                        case ObjectStates.New:
+                        case ObjectStates.Modified:
                             p.Save(cp, ref eMsg);
                             break;
 
@@ -758,8 +758,8 @@ namespace CommonClasses
                 foreach (Phone p in Phones) {
                     p.RefID = ContactID;
                     switch (p.State) {
-                        case ObjectStates.Added:
-                        case ObjectStates.Updated:
+                        case ObjectStates.New:
+                        case ObjectStates.Modified:
                             p.Save(cp, ref eMsg);
                             break;
 
@@ -780,8 +780,8 @@ namespace CommonClasses
                 foreach (EmailAddress ea in EmailAddresses) {
                     ea.RefID = ContactID;
                     switch (ea.State) {
-                        case ObjectStates.Added:
-                        case ObjectStates.Updated:
+                        case ObjectStates.New:
+                        case ObjectStates.Modified:
                             ea.Save(cp, ref eMsg);
                             break;
 
@@ -803,8 +803,8 @@ namespace CommonClasses
                     aa.RefID = ContactID;
                     aa.ContactID = ContactID;
                     switch (aa.ObjectState) {
-                        case ObjectStates.Added:
-                        case ObjectStates.Updated:
+                        case ObjectStates.New:
+                        case ObjectStates.Modified:
                             aa.Save(cp, ref eMsg);
                             break;
 
@@ -819,7 +819,7 @@ namespace CommonClasses
                     // Only alternate addresses are reset to Unchanged after the save, and this
                     // happens for every entry, including deleted ones that are about to be
                     // removed.
-                    aa.ObjectState = ObjectStates.Unchanged;
+                    aa.ObjectState = ObjectStates.NoChange;
                 }
                 foreach (AlternateAddress aa in aasToRemove) {
                     AlternateAddresses.Remove(aa);
@@ -831,9 +831,9 @@ namespace CommonClasses
                     if (mms.RefID == 0)  // null objects passed instaed (new, unsaved settings)
                     {
                         mms.RefID = ContactID;
-                        mms.State = ObjectStates.Added;
+                        mms.State = ObjectStates.New;
                     }
-                    if (mms.State == ObjectStates.Updated || mms.State == ObjectStates.Added) {
+                    if (mms.State == ObjectStates.Modified || mms.State == ObjectStates.New) {
                         mms.Save(cp, ref eMsg);
                     }
                 }
@@ -859,7 +859,7 @@ namespace CommonClasses
                         doo.ColumnName = "";
                         doo.ContactGroupID = 0;
                         doo.OptOutEntirely = true;
-                        doo.OptOutType = OptOutTypes.DoNotPublish;
+                        doo.OptOutType = OptOutTypes.ALL;
                         doo.RefID = ContactID;
                         doo.RefType = ObjectTypes.Contact;
                         if (!doo.Save(cp, ref eMsg)) { return false; }

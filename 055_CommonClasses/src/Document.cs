@@ -197,7 +197,7 @@ namespace CommonClasses
             }
             // A row loaded from the database starts as Unchanged, so it is not saved again unless
             // someone marks it.
-            State = Enums.ObjectStates.Unchanged;
+            State = Enums.ObjectStates.NoChange;
         }
 
         private OleDbParameter[] LoadDBParameters()
@@ -264,7 +264,7 @@ namespace CommonClasses
 
                 case var case4 when case4 == "pdf":
                     {
-                        return Enums.DocumentTypes.Pdf;
+                        return Enums.DocumentTypes.PDF;
                     }
 
                 case var case5 when case5 == "gif":
@@ -273,13 +273,13 @@ namespace CommonClasses
                 case var case8 when case8 == "bmp":
                 case var case9 when case9 == "tiff":
                     {
-                        return Enums.DocumentTypes.Image;
+                        return Enums.DocumentTypes.Picture;
                     }
 
                 case var case10 when case10 == "msg":
                 case var case11 when case11 == "eml":
                     {
-                        return Enums.DocumentTypes.EMail;
+                        return Enums.DocumentTypes.Email;
                     }
 
                 case var case12 when case12 == "txt":
@@ -402,7 +402,7 @@ namespace CommonClasses
             if (!DT.DownloadObject(ref bin, "Documents", "DocumentID", "DocBLOB", ref Id, ref eMsg))
                 return false;
 
-            if (DocType == Enums.DocumentTypes.EMail)
+            if (DocType == Enums.DocumentTypes.Email)
             {
                 // Uses already loaded sub-documents if present, because force is false.
                 if (!LoadSubDocuments(cp, ref eMsg, false))
@@ -602,7 +602,7 @@ namespace CommonClasses
                     if (!UpdateTemplate(cp, ref eMsg))
                         return false;
 
-                    State = Enums.ObjectStates.Unchanged;
+                    State = Enums.ObjectStates.NoChange;
                     return true;
                 }
                 else
@@ -636,7 +636,7 @@ namespace CommonClasses
                         subDoc.ItemID = this.ID;
                         subDoc.ItemType = Enums.ObjectTypes.Document;
                         subDoc.Save(cp, ref eMsg);
-                        this.State = Enums.ObjectStates.Unchanged;
+                        this.State = Enums.ObjectStates.NoChange;
 
                         break;
                     case Enums.ObjectStates.Deleted:
@@ -676,7 +676,7 @@ namespace CommonClasses
                     // save sub documents
                     SaveSubDocuments(cp, ref eMsg);
 
-                    State = Enums.ObjectStates.Unchanged;
+                    State = Enums.ObjectStates.NoChange;
                     return true;
                 }
                 else
@@ -798,7 +798,7 @@ namespace CommonClasses
             string strSQL = "";
             // The state is reset before the delete runs, so it reads Unchanged even if the delete
             // fails.
-            this.State = Enums.ObjectStates.Unchanged;
+            this.State = Enums.ObjectStates.NoChange;
             // Statement documents are soft-deleted by flagging the Statements row with this ID.
             // Everything else goes through DeleteDocument.
             if (this.ItemType == Enums.ObjectTypes.Statement)

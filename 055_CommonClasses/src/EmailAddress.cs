@@ -39,7 +39,7 @@ namespace CommonClasses
         /// </summary>
         public EmailAddress()
         {
-            State = ObjectStates.Added;
+            State = ObjectStates.New;
         }
 
         public EmailAddress(DataRow dr)
@@ -67,7 +67,7 @@ namespace CommonClasses
             IsSecondary = (bool)xNullFunctions.bNull(dr["IsSecondary"]);
             UseInMailMatrix = (bool)xNullFunctions.bNull(dr["UseInMailMatrix"]);
 
-            State = ObjectStates.None;
+            State = ObjectStates.NoChange;
         }
         
         OleDbParameter[] LoadDBParameters()

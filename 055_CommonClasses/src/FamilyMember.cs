@@ -39,7 +39,7 @@ namespace CommonClasses
 
         public FamilyMember()
         {
-            State = ObjectStates.Added;
+            State = ObjectStates.New;
         }
 
         public FamilyMember(DataRow dr)
@@ -55,7 +55,7 @@ namespace CommonClasses
             }
             Notes = xNullFunctions.sNull(dr["Notes"]);
 
-            State = ObjectStates.None;
+            State = ObjectStates.NoChange;
         }
 
         OleDbParameter[] LoadDBParameters()

@@ -28,11 +28,11 @@ namespace CommonClasses
 		}
 		public MailingMatrixItem(DataRow dr)
 		{
-			this.MailingMatrixID = xNullFunctions.iNull(dr["MailingMatrixID"], 0);
+			this.MailingMatrixID = (int)xNullFunctions.iNull(dr["MailingMatrixID"], 0);
 			this.Correspondence = xNullFunctions.sNull(dr["Correspondence"]);
 			this.UserType = (UserTypes)xNullFunctions.iNull(dr["UserType"], 0);
-			this.Fixed = xNullFunctions.bNull(dr["Fixed"], 0);
-			this.ClientID = xNullFunctions.iNull(dr["ClientID"], 0);
+			this.Fixed = (bool)xNullFunctions.bNull(dr["Fixed"], 0);
+			this.ClientID = (int)xNullFunctions.iNull(dr["ClientID"], 0);
 		}
 		private OleDbParameter[] LoadDBParameters()
 		{
@@ -68,7 +68,7 @@ namespace CommonClasses
 					// The new ID is read from the last parameter in the array. That parameter is
 					// @UserID with Input direction, so this depends on the procedure writing back
 					// to it.
-					this.MailingMatrixID = xNullFunctions.iNull(_params[_params.Length - 1].Value);
+					this.MailingMatrixID = (int)xNullFunctions.iNull(_params[_params.Length - 1].Value);
 				}
 
 				return true;
@@ -110,18 +110,18 @@ namespace CommonClasses
 		}
 		public MailingMatrixSetting(DataRow dr)
 		{
-			this.MailingMatrixID = xNullFunctions.iNull(dr["MailingMatrixID"], 0);
+			this.MailingMatrixID = (int)xNullFunctions.iNull(dr["MailingMatrixID"], 0);
 			if (dr.Table.Columns.Contains("Correspondence"))
 			{
 				this.Correspondence = xNullFunctions.sNull(dr["Correspondence"]);
 			}
-			this.Mail = xNullFunctions.bNull(dr["Mail"]);
-			this.Email = xNullFunctions.bNull(dr["Email"]);
-			this.EnabledBitMask = xNullFunctions.iNull(dr["EnabledBitMask"], 0);
-			this.DefaultBitMask = xNullFunctions.iNull(dr["DefaultBitMask"], 0);
+			this.Mail = (bool)xNullFunctions.bNull(dr["Mail"]);
+			this.Email = (bool)xNullFunctions.bNull(dr["Email"]);
+			this.EnabledBitMask = (int)xNullFunctions.iNull(dr["EnabledBitMask"], 0);
+			this.DefaultBitMask = (int)xNullFunctions.iNull(dr["DefaultBitMask"], 0);
 			this.UserType = (MailingMatrixItem.UserTypes)xNullFunctions.iNull(dr["UserType"], 0);
-			this.RefID = xNullFunctions.iNull(dr["RefID"], 0);
-			this.IsSet = xNullFunctions.bNull(dr["IsSet"], 0);
+			this.RefID = (int)xNullFunctions.iNull(dr["RefID"], 0);
+			this.IsSet = (bool)xNullFunctions.bNull(dr["IsSet"], 0);
 
 			// Strip bit 4 first so that bits 2 and 1 can be read by subtraction; bit 4 carries no
 			// setting here. Example: 7 -> 3 -> email on -> 1 -> mail on.

@@ -105,7 +105,7 @@ namespace CommonClasses
 			this._UserRefID = this._cp.User.RefID;
 			if (dr.Table.Columns.Contains("NoteID"))
 			{
-				this.NoteID = xNullFunctions.iNull(dr["NoteID"], 0);
+				this.NoteID = (int)xNullFunctions.iNull(dr["NoteID"], 0);
 			}
 			if (dr.Table.Columns.Contains("RefType"))
 			{
@@ -113,11 +113,11 @@ namespace CommonClasses
 			}
 			if (dr.Table.Columns.Contains("RefID"))
 			{
-				this.RefID = xNullFunctions.iNull(dr["RefID"], 0);
+				this.RefID = (int)xNullFunctions.iNull(dr["RefID"], 0);
 			}
 			if (dr.Table.Columns.Contains("CategoryID"))
 			{
-				this.CategoryID = xNullFunctions.iNull(dr["CategoryID"], 0);
+				this.CategoryID = (int)xNullFunctions.iNull(dr["CategoryID"], 0);
 			}
 			if (dr.Table.Columns.Contains("Type"))
 			{
@@ -129,27 +129,27 @@ namespace CommonClasses
 			}
 			if (dr.Table.Columns.Contains("NoteDate"))
 			{
-				this.NoteDate = xNullFunctions.dNull(dr["NoteDate"]);
+				this.NoteDate = (DateTime)xNullFunctions.dNull(dr["NoteDate"]);
 			}
 			if (dr.Table.Columns.Contains("InternalViewOnly"))
 			{
-				this.InternalViewOnly = xNullFunctions.bNull(dr["InternalViewOnly"]);
+				this.InternalViewOnly = (bool)xNullFunctions.bNull(dr["InternalViewOnly"]);
 			}
 			if (dr.Table.Columns.Contains("BoardMembersOK"))
 			{
-				this.BoardMembersOK = xNullFunctions.bNull(dr["BoardMembersOK"]);
+				this.BoardMembersOK = (bool)xNullFunctions.bNull(dr["BoardMembersOK"]);
 			}
 			if (dr.Table.Columns.Contains("AlertID"))
 			{
-				this.AlertID = xNullFunctions.iNull(dr["AlertID"], 0);
+				this.AlertID = (int)xNullFunctions.iNull(dr["AlertID"], 0);
 			}
 			if (dr.Table.Columns.Contains("TaskID"))
 			{
-				this.TaskID = xNullFunctions.iNull(dr["TaskID"], 0);
+				this.TaskID = (int)xNullFunctions.iNull(dr["TaskID"], 0);
 			}
 			if (dr.Table.Columns.Contains("AuthorID"))
 			{
-				this.AuthorID = xNullFunctions.iNull(dr["AuthorID"], 0);
+				this.AuthorID = (int)xNullFunctions.iNull(dr["AuthorID"], 0);
 			}
 			if (dr.Table.Columns.Contains("Author"))
 			{
@@ -165,17 +165,17 @@ namespace CommonClasses
 			}
 			if (dr.Table.Columns.Contains("DateCreated"))
 			{
-				this.CreateDate = xNullFunctions.dNull(dr["DateCreated"]);
+				this.CreateDate = (DateTime)xNullFunctions.dNull(dr["DateCreated"]);
 			}
 			if (dr.Table.Columns.Contains("Recurring"))
 			{
-				this.Recurring = xNullFunctions.bNull(dr["Recurring"]);
+				this.Recurring = (bool)xNullFunctions.bNull(dr["Recurring"]);
 			}
 			if (dr.Table.Columns.Contains("CreatedByName"))
 			{
 				this.CreatedByName = xNullFunctions.sNull(dr["CreatedByName"]);
 			}
-			this.State = Enums.ObjectStates.Loaded;
+			this.State = Enums.ObjectStates.NoChange;
 		}
 
 		private void InitializeObjects()
@@ -241,7 +241,7 @@ namespace CommonClasses
 				{
 					// @NewID is the last parameter in LoadDBParameters. It must stay last, or this
 					// reads the wrong value.
-					this.NoteID = xNullFunctions.iNull(_params[_params.Length - 1].Value);
+					this.NoteID = (int)xNullFunctions.iNull(_params[_params.Length - 1].Value);
 				}
 
 				// Documents are saved only after the note exists, because each one is keyed to
@@ -255,7 +255,7 @@ namespace CommonClasses
 				}
 				// A reminder is raised only when the flag is set and the date is later than the
 				// value dNull returns for null.
-				if (this.Reminder && this.ReminderDate > xNullFunctions.dNull(null))
+				if (this.Reminder && this.ReminderDate > (DateTime)xNullFunctions.dNull(null))
 				{
 					if (!this.CreateReminder(this.ReminderDate, ref eMsg))
 					{
@@ -281,12 +281,12 @@ namespace CommonClasses
 				switch (item.State)
 				{
 					case Enums.ObjectStates.New:
-					case Enums.ObjectStates.Dirty:
+					case Enums.ObjectStates.Modified:
 						item.ItemID = this.NoteID;
 						item.ItemType = Enums.ObjectTypes.Note;
 						item.Save(this._cp, ref eMsg);
 						// This sets the note's own state, not the document's state.
-						this.State = Enums.ObjectStates.Loaded;
+						this.State = Enums.ObjectStates.NoChange;
 						break;
 					case Enums.ObjectStates.Deleted:
 						item.Delete(this._cp, ref eMsg);

@@ -51,8 +51,8 @@ namespace CommonClasses
         /// </summary>
         public Pet(DataRow dr)
         {
-            PetID = iNull(dr["PetID"]);
-            ContactID = iNull(dr["ContactID"]);
+            PetID = (int)iNull(dr["PetID"]);
+            ContactID = (int)iNull(dr["ContactID"]);
             Name = sNull(dr["Name"]);
             Type = sNull(dr["Type"]);
             Breed = sNull(dr["Breed"]);
@@ -61,7 +61,7 @@ namespace CommonClasses
             Notes = sNull(dr["Notes"]);
 
             // State
-            State = ObjectStates.InActive;
+            State = ObjectStates.NoChange;
         }
 
         private OleDbParameter[] LoadDBParameters()
@@ -78,7 +78,7 @@ namespace CommonClasses
                 BuildParam(OleDbType.VarChar, sNull(LicenseNumber), "@LicenseNumber", ParameterDirection.Input, 50),
                 BuildParam(OleDbType.LongVarChar, sNull(Notes), "@Notes", ParameterDirection.Input),
                 BuildParam(OleDbType.Integer, UserRefID, "@EmployeeID", ParameterDirection.Input),
-                BuildParam(OleDbType.Boolean, State == ObjectStates.Del, "@IsDeleted", ParameterDirection.Input),
+                BuildParam(OleDbType.Boolean, State == ObjectStates.Deleted, "@IsDeleted", ParameterDirection.Input),
                 BuildParam(OleDbType.Integer, 0, "@NewID", ParameterDirection.Output)
             };
 
@@ -149,7 +149,7 @@ namespace CommonClasses
 
                 // NewID
                 if (PetID <= 0)
-                    PetID = iNull(p[p.Length - 1].Value);
+                    PetID = (int)iNull(p[p.Length - 1].Value);
 
                 // Photo
                 byte[] b = new byte[] { };

@@ -53,10 +53,10 @@ namespace CommonClasses
 
         private void LoadPhone(DataRow dr)
         {
-            PhoneID = iNull(dr["PhoneID"]);
+            PhoneID = (int)iNull(dr["PhoneID"]);
             RefType = (ObjectTypes)iNull(dr["RefType"]);
-            RefID = iNull(dr["RefID"]);
-            PhoneType = iNull(dr["PhoneType"]);
+            RefID = (int)iNull(dr["RefID"]);
+            PhoneType = (int)iNull(dr["PhoneType"]);
             // The display-name columns are optional in the row. When one is absent its property
             // stays null and no lookup is done.
             if (dr.Table.Columns.Contains("PhoneTypeName"))
@@ -64,14 +64,14 @@ namespace CommonClasses
             AreaCode = sNull(dr["AreaCode"]);
             Number = sNull(dr["Number"]);
             Extension = sNull(dr["Extension"]);
-            IsPrimary = bNull(dr["IsPrimary"]);
-            IsSecondary = bNull(dr["IsSecondary"]);
+            IsPrimary = (bool)bNull(dr["IsPrimary"]);
+            IsSecondary = (bool)bNull(dr["IsSecondary"]);
             NameOption = (NameOptions)iNull(dr["NameOption"]);
             if (dr.Table.Columns.Contains("NameOptionName"))
                 NameOptionName = sNull(dr["NameOptionName"]);
 
             // State
-            State = ObjectStates.InActive;
+            State = ObjectStates.NoChange;
         }
 
         private OleDbParameter[] LoadDBParameters()
@@ -116,7 +116,7 @@ namespace CommonClasses
 
                 // NewID
                 if (PhoneID <= 0)
-                    PhoneID = iNull(p[p.Length - 1].Value);
+                    PhoneID = (int)iNull(p[p.Length - 1].Value);
 
                 return true;
             }

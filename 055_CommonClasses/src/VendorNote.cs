@@ -63,27 +63,27 @@ namespace CommonClasses
 		{
 			cp = _cp;
 			UserRefID = cp.User.RefID;
-			NoteID = dr["VendorNoteID"].iNull();
-			VendorID = dr["VendorID"].iNull();
+			NoteID = (int)xNullFunctions.iNull(dr["VendorNoteID"]);
+			VendorID = (int)xNullFunctions.iNull(dr["VendorID"]);
 			RefType = Enums.ObjectTypes.Vendor;
 			RefID = VendorID;
-			CategoryID = dr["CategoryID"].iNull();
-			Type = Enums.NoteTypes.VendorNote;
-			NoteText = dr["Note"].sNull();
-			NoteDate = dr["NoteDate"].dNull();
-			InternalViewOnly = dr["InternalViewOnly"].bNull();
-			BoardMembersOK = dr["BoardMembersOK"].bNull();
-			AlertID = dr["AlertID"].iNull();
-			TaskID = dr["TaskID"].iNull();
-			AuthorID = dr["AuthorID"].iNull();
-			Author = dr["Author"].sNull();
-			Category = dr["Category"].sNull();
-			IsJobRated = dr["IsJobRated"].bNull();
-			IsAdminRated = dr["IsAdminRated"].bNull();
-			JobRating = dr["JobRating"].iNull();
-			AdminRating = dr["AdminRating"].iNull();
-			GroupID = dr["GroupID"].iNull();
-			State = Enums.ObjectStates.Initialized;
+			CategoryID = (int)xNullFunctions.iNull(dr["CategoryID"]);
+			Type = Enums.NoteTypes.Vendor;
+			NoteText = xNullFunctions.sNull(dr["Note"]);
+			NoteDate = (DateTime)xNullFunctions.dNull(dr["NoteDate"]);
+			InternalViewOnly = (bool)xNullFunctions.bNull(dr["InternalViewOnly"]);
+			BoardMembersOK = (bool)xNullFunctions.bNull(dr["BoardMembersOK"]);
+			AlertID = (int)xNullFunctions.iNull(dr["AlertID"]);
+			TaskID = (int)xNullFunctions.iNull(dr["TaskID"]);
+			AuthorID = (int)xNullFunctions.iNull(dr["AuthorID"]);
+			Author = xNullFunctions.sNull(dr["Author"]);
+			Category = xNullFunctions.sNull(dr["Category"]);
+			IsJobRated = (bool)xNullFunctions.bNull(dr["IsJobRated"]);
+			IsAdminRated = (bool)xNullFunctions.bNull(dr["IsAdminRated"]);
+			JobRating = (int)xNullFunctions.iNull(dr["JobRating"]);
+			AdminRating = (int)xNullFunctions.iNull(dr["AdminRating"]);
+			GroupID = (int)xNullFunctions.iNull(dr["GroupID"]);
+			State = Enums.ObjectStates.NoChange;
 		}
 
 		private OleDbParameter[] LoadDBParameters()
@@ -152,7 +152,7 @@ namespace CommonClasses
 
 				//add NoteID if new created
 				if( NoteID <= 0 )
-					NoteID = _params[_params.Length - 1].Value.iNull();
+					NoteID = (int)xNullFunctions.iNull(_params[_params.Length - 1].Value);
 
 				//Save Attachments
 				List<Document> removeList = new List<Document>();
@@ -167,7 +167,7 @@ namespace CommonClasses
 						document.Save( cp, ref eMsg );
 						// This sets the note's own State, not the document's, and a failed
 						// document save is not checked before moving on.
-						State = Enums.ObjectStates.Initialized;
+						State = Enums.ObjectStates.NoChange;
 					}
 					else if( document.State == Enums.ObjectStates.Deleted )
 					{
@@ -187,7 +187,7 @@ namespace CommonClasses
 					return false;
 
 				//Create Reminder
-				if( Reminder && ReminderDate > xNullFunctions.dNull( null ) )
+				if( Reminder && ReminderDate > (DateTime)xNullFunctions.dNull( null ) )
 					if( !CreateReminder( ReminderDate, ref eMsg ) )
 						return false;
 
@@ -212,8 +212,8 @@ namespace CommonClasses
 			{
 				// The delete call is built as a SQL string from integers only; iNull(1) supplies
 				// the value used when one is missing.
-				string sql = "EXEC DeleteObject " + Enums.ObjectTypes.VendorNote.iNull( 1 ) + ", " + NoteID.iNull( 1 ) +
-							 ", " + UserRefID.iNull( 1 );
+				string sql = "EXEC DeleteObject " + xNullFunctions.iNull(Enums.ObjectTypes.VendorNote, 1) + ", " + xNullFunctions.iNull(NoteID, 1) +
+							 ", " + xNullFunctions.iNull(UserRefID, 1);
 				return data.ExecuteSQL( sql, ref eMsg );
 			}
 			catch( Exception ex )

@@ -3,6 +3,7 @@ using LoggingService;
 using Newtonsoft.Json;
 using SendGrid;
 using SendGrid.Helpers.Mail;
+using EmailAddress = SendGrid.Helpers.Mail.EmailAddress;
 using Serilog;
 using System;
 using System.Collections.Concurrent;

@@ -106,7 +106,7 @@ Imports LoggingService
     ''' This is the same lazy load as the PostingCode property below, but it uses the given
     ''' connection instead of the shared DT. Without a posting code ID it returns Nothing.
     ''' </summary>
-    Default Public Readonly Property PostingCode(ByVal LocalDT As Data) As Object
+    Public Readonly Property PostingCode(ByVal LocalDT As Data) As Object
         Get
             If mPostingCode Is Nothing And mPostingCodeID > 0 Then
                 mPostingCode = GetPostingCodeFromID(LocalDT)

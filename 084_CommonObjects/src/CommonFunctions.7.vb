@@ -7,15 +7,15 @@ Partial Public Class CommonFunctions
 #Region "Mgmt Co Definition Functions"
 
     '=======================================================================
-    '  Description: Instantiates a new Caliber.Base.Models.MgmtCoSetting object and loads values from database
+    '  Description: Instantiates a new Telmevia.Base.Models.MgmtCoSetting object and loads values from database
     '
     '       Inputs: ldt (CaliberData.Data) - instance of data class
-    '      Returns: Caliber.Base.Models.MgmtCoSetting containing all management company settings
+    '      Returns: Telmevia.Base.Models.MgmtCoSetting containing all management company settings
     '=======================================================================
-    Public Shared Function GetMgmtCoSetting(ByVal ldt As CaliberData.Data) As Caliber.Base.Models.MgmtCoSetting
+    Public Shared Function GetMgmtCoSetting(ByVal ldt As CaliberData.Data) As Telmevia.Base.Models.MgmtCoSetting
 
         '//Instantiate new MgmtCoSetting
-        Dim oMgmtCoSetting As Caliber.Base.Models.MgmtCoSetting = New Caliber.Base.Models.MgmtCoSetting
+        Dim oMgmtCoSetting As Telmevia.Base.Models.MgmtCoSetting = New Telmevia.Base.Models.MgmtCoSetting
 
         '//Ensure data class is provided (require data class in this model)
         If ldt Is Nothing Then
@@ -107,11 +107,11 @@ Partial Public Class CommonFunctions
             oMgmtCoSetting.PayLeaseMgmtCoId = IIf(IsDBNull(orow("PayLeaseMgmtCoId")), String.Empty, orow("PayLeaseMgmtCoId"))
             If Not IsDBNull(orow("PostingLimitDays")) Then oMgmtCoSetting.PostingLimitDays = CInt(IIf(IsDBNull(orow("PostingLimitDays")), 0, orow("PostingLimitDays")))
             If Not IsDBNull(orow("APGLSettingID")) Then
-                oMgmtCoSetting.ApGlSettingId = New Caliber.Base.Models.ApGlSetting(orow("APGLSettingID").ToString)
+                oMgmtCoSetting.ApGlSettingId = New Telmevia.Base.Models.ApGlSetting(orow("APGLSettingID").ToString)
             Else
                 ' A null APGLSettingID still produces an ApGlSetting, built from a fixed string,
                 ' so ApGlSettingId is never Nothing once this method returns.
-                oMgmtCoSetting.ApGlSettingId = New Caliber.Base.Models.ApGlSetting("0000000")
+                oMgmtCoSetting.ApGlSettingId = New Telmevia.Base.Models.ApGlSetting("0000000")
             End If
             oMgmtCoSetting.UseResaleDocs = IIf(IsDBNull(orow("UseResaleDocs")), False, orow("UseResaleDocs"))
             ' CustomerId is assigned a second time here, so the final value is 0 whenever

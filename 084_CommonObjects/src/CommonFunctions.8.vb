@@ -18,7 +18,7 @@ Partial Public Class CommonFunctions
     ''' Writes one request through SaveBankAccountRequest2. A failed call throws with the
     ''' procedure's error text.
     ''' </summary>
-    Public Shared Sub SaveBankAccountRequest(request As Caliber.Base.Models.BankAccountRequest, ldt As CaliberData.Data)
+    Public Shared Sub SaveBankAccountRequest(request As Telmevia.Base.Models.BankAccountRequest, ldt As CaliberData.Data)
         If ldt Is Nothing Then
             Throw New ArgumentNullException("Data class cannot be null.")
         End If
@@ -42,8 +42,8 @@ Partial Public Class CommonFunctions
         End Try
     End Sub
 
-    Public Shared Function GetBankAccountRequest(requestId As Integer, ldt As CaliberData.Data) As Caliber.Base.Models.BankAccountRequest
-        Dim bankAcctReq As New Caliber.Base.Models.BankAccountRequest
+    Public Shared Function GetBankAccountRequest(requestId As Integer, ldt As CaliberData.Data) As Telmevia.Base.Models.BankAccountRequest
+        Dim bankAcctReq As New Telmevia.Base.Models.BankAccountRequest
         If ldt Is Nothing Then
             Throw New ArgumentNullException("Data class cannot be null.")
         End If
@@ -88,7 +88,7 @@ Partial Public Class CommonFunctions
         Return bankAcctReq
     End Function
 
-    Public Shared Function GetPendingBankAccountRequests(ldt As CaliberData.Data) As List(Of Caliber.Base.Models.BankAccountRequest)
+    Public Shared Function GetPendingBankAccountRequests(ldt As CaliberData.Data) As List(Of Telmevia.Base.Models.BankAccountRequest)
         If ldt Is Nothing Then
             Throw New ArgumentNullException("ldt")
         End If
@@ -97,12 +97,12 @@ Partial Public Class CommonFunctions
         If Not ldt.ExecuteSPFill("[GetPendingBankAccountRequests]", "accts", ds, errMsg) Then
             Throw New Exception(errMsg)
         End If
-        Dim l As New List(Of Caliber.Base.Models.BankAccountRequest)
+        Dim l As New List(Of Telmevia.Base.Models.BankAccountRequest)
         ' An empty result gives an empty list, not Nothing.
         For Each row As DataRow In ds.Tables("accts").Rows
             ' RequestID is read without a DBNull check, so the procedure must always return
             ' it. A DBNull there fails the conversion.
-            Dim req As New Caliber.Base.Models.BankAccountRequest With {
+            Dim req As New Telmevia.Base.Models.BankAccountRequest With {
                 .RequestId = row("RequestID")
             }
             If Not IsDBNull(row("AccountID")) Then

@@ -1,4 +1,4 @@
-Imports TelmeviaData
+Imports CaliberData
 Imports CommonClasses
 Imports DevExpress.XtraEditors
 Imports DevExpress.XtraGrid

@@ -27,7 +27,7 @@ Public Class QRGenerator
     If lDs.Tables(0).Rows.Count = 0 Then Throw New Exception("There are no settings with name '" & pSettingName & "'.")
     Return lDs.Tables(0).Rows(0)("SettingValue").ToString
   End Function
-  Public Shared Function GetSingleQRURL(pMgmtCoID As Integer, pClientID As Integer, pAccountID As Integer, Optional ByVal integrationPartnerId As Integer = (-1), Optional ByVal qrCampaign As QrCampaigns = QrCampaigns.QrCoupons) As String
+  Public Shared Function GetSingleQRURL(pMgmtCoID As Integer, pClientID As Integer, pAccountID As Integer, Optional ByVal integrationPartnerId As Integer = (-1), Optional ByVal qrCampaign As QrCampaigns = QrCampaigns.Coupon) As String
     ' Task.Run runs the async call on the thread pool, so its awaits do not try to resume on the
     ' Windows Forms thread that Wait is blocking. Errors surface wrapped in an AggregateException.
     Dim lTask = System.Threading.Tasks.Task.Run(Function() GetSingleQRURLAsync(pMgmtCoID, pClientID, pAccountID, integrationPartnerId, qrCampaign))
@@ -35,19 +35,19 @@ Public Class QRGenerator
     Return lTask.Result
   End Function
 
-  Public Shared Function GetMultipleQRUrl(ByVal pRequest As List(Of QRRequest), Optional ByVal integrationPartnerId As Integer = -1, Optional ByVal qrCampaign As QrCampaigns = QrCampaigns.QrCoupons) As List(Of QRRequest)
+  Public Shared Function GetMultipleQRUrl(ByVal pRequest As List(Of QRRequest), Optional ByVal integrationPartnerId As Integer = -1, Optional ByVal qrCampaign As QrCampaigns = QrCampaigns.Coupon) As List(Of QRRequest)
     Dim lTask = Task.Run(Function() GetMultipleQRUrlAsync(pRequest, integrationPartnerId, qrCampaign))
     lTask.Wait()
     Return lTask.Result
   End Function
 
-  Public Shared Function ValidateQRUrl(ByVal pRequest As List(Of QRRequest), Optional ByVal qrCampaign As QrCampaigns = QrCampaigns.QrCoupons) As List(Of QRRequest)
+  Public Shared Function ValidateQRUrl(ByVal pRequest As List(Of QRRequest), Optional ByVal qrCampaign As QrCampaigns = QrCampaigns.Coupon) As List(Of QRRequest)
     Dim lTask = Task.Run(Function() ValidateQRUrlAsync(pRequest, qrCampaign))
     lTask.Wait()
     Return lTask.Result
   End Function
 
-  Public Shared Function GetValidatedQrUrls(ByVal pRequest As List(Of QRRequest), Optional ByVal integrationPartnerId As Integer = -1, Optional ByVal customerId As Integer = -1, Optional ByVal qrCampaign As QrCampaigns = QrCampaigns.QrCoupons) As List(Of QRRequest)
+  Public Shared Function GetValidatedQrUrls(ByVal pRequest As List(Of QRRequest), Optional ByVal integrationPartnerId As Integer = -1, Optional ByVal customerId As Integer = -1, Optional ByVal qrCampaign As QrCampaigns = QrCampaigns.Coupon) As List(Of QRRequest)
     Dim defaultQrUrl As String = ""
 
     ' Call GetMultipleQRUrl function
@@ -121,7 +121,7 @@ Public Class QRGenerator
       Case CouponTypes.Earn, CouponTypes.Redeem, CouponTypes.RedeemSnap, CouponTypes.DoItYourself, CouponTypes.Rebate, CouponTypes.RedeemRad, CouponTypes.OverrideGMessage, CouponTypes.SocialLike
         Return QrCampaigns.SDNP
       Case Else
-        Return QrCampaigns.QrCoupons
+        Return QrCampaigns.Coupon
     End Select
   End Function
 

@@ -1,5 +1,5 @@
 Imports System.Threading
-Imports TelmeviaData
+Imports CaliberData
 Imports AlmeVo
 Imports AlmeVo.Enums
 

@@ -50,7 +50,7 @@ namespace GLData
                     {
                         ErrorReporting.Functions functions = new ErrorReporting.Functions();
                         string sErr = "GLLD-01 : ";
-                        functions.LogError(Enums.ObjectTypes.Miscellaneous, 0, exc.ToString(), exc.StackTrace.ToString(), sErr + "LoadGLTransactionFromID", _userConnection.UserID);
+                        functions.LogError(Enums.ObjectTypes.Other, 0, exc.ToString(), exc.StackTrace.ToString(), sErr + "LoadGLTransactionFromID", _userConnection.UserID);
                         // Callers get a fixed message; the full exception is only in the error log
                         // under GLLD-01.
                         erMsg = "Error loading GL Transaction from the database.";

@@ -39,7 +39,7 @@ namespace GLData
                 string sErr = "Error GLSF-01 : ";
                 // The logged tag and user message name SaveGLEntry even though this method only
                 // fetches a token.
-                functions.LogError(Enums.ObjectTypes.Miscellaneous, 0, exc.ToString(), exc.StackTrace.ToString(), sErr + "SaveGLEntry", _AppConn.UserID);
+                functions.LogError(Enums.ObjectTypes.Other, 0, exc.ToString(), exc.StackTrace.ToString(), sErr + "SaveGLEntry", _AppConn.UserID);
                 erMsg = "Error saving GL Entry to the database.";
                 return false;
             }
@@ -90,13 +90,13 @@ namespace GLData
                 if (!_DT.ExecuteSP(sSP, ref colParams, ref erMsg)) { return false; }
                 // The output parameter is read by position, so @NewID must stay the last parameter
                 // added in GetParams_SaveGLRecord; a null or missing value yields 0.
-                iNewID = xNullFunctions.iNull(colParams[colParams.Length - 1].Value,0,true);
+                iNewID = (int)xNullFunctions.iNull(colParams[colParams.Length - 1].Value,0,true);
             }
             catch (Exception exc)
             {
                 ErrorReporting.Functions functions = new ErrorReporting.Functions();
                 string sErr = "Error GLSF-02 : ";
-                functions.LogError(Enums.ObjectTypes.Miscellaneous, 0, exc.ToString(), exc.StackTrace.ToString(), sErr + "SaveGLRecord", _AppConn.UserID);
+                functions.LogError(Enums.ObjectTypes.Other, 0, exc.ToString(), exc.StackTrace.ToString(), sErr + "SaveGLRecord", _AppConn.UserID);
                 erMsg = "Error saving GL Entry to the database.";
                 return false;
             }

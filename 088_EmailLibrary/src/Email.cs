@@ -759,7 +759,7 @@ namespace EmailLibrary
             {
                 foreach (DataRow row in creds.Tables["Creds"].Rows)
                 {
-                    apiKey = Encryption.Encryption.DECRYPT64(row["key"].sNull(), "SendGrid");
+                    apiKey = Encryption.Encryption.DECRYPT64(sNull(row["key"]), "SendGrid");
                     break;
                 }
             }
@@ -982,7 +982,7 @@ namespace EmailLibrary
                 {
                     try
                     {
-                        ma = new MailAddress(r["Email"].sNull(), r["DisplayName"].sNull());
+                        ma = new MailAddress(sNull(r["Email"]), sNull(r["DisplayName"]));
                         break;
                     }
                     catch (Exception ex)

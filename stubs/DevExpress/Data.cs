@@ -99,31 +99,39 @@ namespace DevExpress.Data
 
         /// <summary>Reloads with the given filter and sort.</summary>
         public void Apply(VirtualServerModeConfigurationInfo info) { config = info ?? new VirtualServerModeConfigurationInfo(null, null); Refresh(); }
+        object userData;
+        /// <summary>True while the last batch said more rows can be had.</summary>
+        public bool MoreRowsAvailable { get; private set; }
+        /// <summary>Starts over: ConfigurationChanged (its UserData goes to the MoreRows calls), then the first batch.</summary>
         public void Refresh()
         {
             rows.Clear();
             var cfg = new VirtualServerModeRowsEventArgs(0, config, null, CancellationToken.None);
             ConfigurationChanged?.Invoke(this, cfg);
-            object userData = cfg.UserData;
-            if (cfg.RowsTask != null) { if (!Take(cfg.RowsTask, ref userData)) { Refreshed?.Invoke(this, EventArgs.Empty); return; } }
-            else if (userData is IEnumerable first && !(userData is string)) { foreach (var r in first) rows.Add(r); }
-            for (int guard = 0; guard < 100000; guard++)
-            {
-                var e = new VirtualServerModeRowsEventArgs(rows.Count, config, userData, CancellationToken.None);
-                MoreRows?.Invoke(this, e);
-                if (e.RowsTask == null || !Take(e.RowsTask, ref userData)) break;
-            }
+            userData = cfg.UserData;
+            MoreRowsAvailable = true;
+            if (cfg.RowsTask != null) Take(cfg.RowsTask); else LoadMore();
             Refreshed?.Invoke(this, EventArgs.Empty);
         }
-        bool Take(Task<VirtualServerModeRowsTaskResult> task, ref object userData)
+        /// <summary>Asks MoreRows for the next batch (as the grid does when the user reaches the last row).</summary>
+        public bool LoadMore()
+        {
+            if (!MoreRowsAvailable) return false;
+            var e = new VirtualServerModeRowsEventArgs(rows.Count, config, userData, CancellationToken.None);
+            MoreRows?.Invoke(this, e);
+            if (e.RowsTask == null) { MoreRowsAvailable = false; return false; }
+            return Take(e.RowsTask);
+        }
+        bool Take(Task<VirtualServerModeRowsTaskResult> task)
         {
             if (task.Status == TaskStatus.Created) task.Start();
             var res = task.Result;
-            if (res == null) return false;
+            if (res == null) { MoreRowsAvailable = false; return false; }
             int before = rows.Count;
             if (res.Rows != null) foreach (var r in res.Rows) rows.Add(r);
             userData = res.UserData;
-            return res.MoreRowsAvailable && rows.Count > before;
+            MoreRowsAvailable = res.MoreRowsAvailable && rows.Count > before;
+            return rows.Count > before;
         }
         /// <summary>Distinct values of a column, through the GetUniqueValues handler.</summary>
         public object[] UniqueValues(string field)

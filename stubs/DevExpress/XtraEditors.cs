@@ -34,6 +34,7 @@ namespace DevExpress.XtraEditors
         public ToolTipController ToolTipController { get; set; }
         public string ToolTip { get; set; }
         public SuperToolTip SuperTip { get; set; }
+        public IStyleController StyleController { get; set; }
         public bool IsDesignMode => DesignMode || LicenseManager.UsageMode == LicenseUsageMode.Designtime;
         protected virtual void OnAppearanceChanged()
         {
@@ -395,7 +396,7 @@ namespace DevExpress.XtraEditors
             get => Properties.Items.IndexOf(EditValue);
             set => EditValue = value >= 0 && value < Properties.Items.Count ? Properties.Items[value] : null;
         }
-        public object SelectedItem { get => SelectedIndex >= 0 ? EditValue : null; set => EditValue = value; }
+        public virtual object SelectedItem { get => SelectedIndex >= 0 ? EditValue : null; set => EditValue = value; }
         protected override object ParseText(string text)
         {
             foreach (var i in Properties.Items) if (Convert.ToString(i) == text) return i;
@@ -692,6 +693,7 @@ namespace DevExpress.XtraEditors
             };
         }
         public SimpleButtonImageOptions ImageOptions { get; }
+        public IStyleController StyleController { get; set; }
         public AppearanceObject Appearance { get; } = new AppearanceObject();
         public AppearanceObject AppearanceHovered { get; } = new AppearanceObject();
         public AppearanceObject AppearancePressed { get; } = new AppearanceObject();
@@ -819,7 +821,7 @@ namespace DevExpress.XtraEditors
         bool syncing;
         public CheckedListBoxControl()
         {
-            box = new CheckedListBox { Dock = DockStyle.Fill, CheckOnClick = true, IntegralHeight = false };
+            box = new DrawingCheckedListBox(this) { Dock = DockStyle.Fill, CheckOnClick = true, IntegralHeight = false };
             Controls.Add(box);
             Items = new CheckedListBoxItemCollection(this);
             box.ItemCheck += (s, e) =>
@@ -841,6 +843,25 @@ namespace DevExpress.XtraEditors
         public event ItemCheckEventHandler ItemCheck;
         public event ItemCheckingEventHandler ItemChecking;
         public event EventHandler SelectedIndexChanged;
+        /// <summary>Raised as each item is drawn; the handler may change the item's Appearance (font, colours).</summary>
+        public event ListBoxDrawItemEventHandler DrawItem;
+        /// <summary>The list box that raises DrawItem and draws the item with the appearance the handler left.</summary>
+        sealed class DrawingCheckedListBox : CheckedListBox
+        {
+            readonly CheckedListBoxControl owner;
+            internal DrawingCheckedListBox(CheckedListBoxControl owner) { this.owner = owner; }
+            protected override void OnDrawItem(DrawItemEventArgs e)
+            {
+                if (owner.DrawItem != null && e.Index >= 0 && e.Index < owner.Items.Count)
+                {
+                    var a = new AppearanceObject { Font = e.Font, ForeColor = e.ForeColor, BackColor = e.BackColor };
+                    var args = new ListBoxDrawItemEventArgs(e.Graphics, a, e.Bounds, owner.Items[e.Index], e.Index, e.State);
+                    owner.DrawItem(owner, args);
+                    e = new DrawItemEventArgs(e.Graphics, a.Font ?? e.Font, e.Bounds, e.Index, e.State, a.ForeColor.IsEmpty ? e.ForeColor : a.ForeColor, a.BackColor.IsEmpty ? e.BackColor : a.BackColor);
+                }
+                base.OnDrawItem(e);
+            }
+        }
         public bool CheckOnClick { get => box.CheckOnClick; set => box.CheckOnClick = value; }
         public bool MultiColumn { get => box.MultiColumn; set => box.MultiColumn = value; }
         public SelectionMode SelectionMode { get => box.SelectionMode; set => box.SelectionMode = value; }
@@ -911,4 +932,18 @@ namespace DevExpress.XtraEditors
         public bool Contains(object value) => IndexOf(value) >= 0;
         public System.Collections.IEnumerator GetEnumerator() => list.GetEnumerator();
     }
+
+    public class ListBoxDrawItemEventArgs : EventArgs
+    {
+        public ListBoxDrawItemEventArgs(Graphics graphics, AppearanceObject appearance, Rectangle bounds, object item, int index, DrawItemState state)
+        { Graphics = graphics; Appearance = appearance; Bounds = bounds; Item = item; Index = index; State = state; }
+        public Graphics Graphics { get; }
+        public AppearanceObject Appearance { get; }
+        public Rectangle Bounds { get; }
+        public object Item { get; }
+        public int Index { get; }
+        public DrawItemState State { get; }
+        public bool Handled { get; set; }
+    }
+    public delegate void ListBoxDrawItemEventHandler(object sender, ListBoxDrawItemEventArgs e);
 }

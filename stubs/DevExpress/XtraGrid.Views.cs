@@ -141,7 +141,12 @@ namespace DevExpress.XtraGrid.Views.Base
             list = new ArrayList(); props = new PropertyDescriptorCollection(null);
             var ds = DataSource;
             if (ds == null) return;
-            if (ds is VirtualServerModeSource vs && vs.Count == 0) vs.Refresh();
+            if (ds is VirtualServerModeSource vs)
+            {
+                vs.Refreshed -= OnServerRefreshed;
+                if (vs.Count == 0) vs.Refresh();
+                vs.Refreshed += OnServerRefreshed;
+            }
             string member = GridControl?.DataMember ?? "";
             try
             {
@@ -204,9 +209,12 @@ namespace DevExpress.XtraGrid.Views.Base
             int prevFocusedSource = focused >= 0 && focused < rows.Count ? rows[focused] : -1;
             var selSources = selected.Where(h => h >= 0 && h < rows.Count).Select(h => rows[h]).ToList();
             rows.Clear();
-            HashSet<object> filterRows = FilterMatches();
+            var server = DataSource as VirtualServerModeSource;
+            if (server != null && ApplyServerConfig(server)) list = server.GetList();
+            HashSet<object> filterRows = server != null ? null : FilterMatches();
             for (int i = 0; i < list.Count; i++)
             {
+                if (server != null) { rows.Add(i); continue; }
                 bool visible = filterRows == null || filterRows.Contains(RowKey(i));
                 if (CustomRowFilter != null)
                 {
@@ -216,7 +224,7 @@ namespace DevExpress.XtraGrid.Views.Base
                 }
                 if (visible) rows.Add(i);
             }
-            SortRows();
+            if (server == null) SortRows();
             selected.Clear();
             foreach (var s in selSources) { int h = rows.IndexOf(s); if (h >= 0) selected.Add(h); }
             int newFocus = resetFocus || prevFocusedSource < 0 ? (rows.Count > 0 ? 0 : GridControl.InvalidRowHandle) : rows.IndexOf(prevFocusedSource);
@@ -229,6 +237,24 @@ namespace DevExpress.XtraGrid.Views.Base
             ShowFocus();
             if (prev != focused || resetFocus) FocusedRowChanged?.Invoke(this, new FocusedRowChangedEventArgs(prev, focused));
         }
+        /// <summary>A server-mode source filters and sorts itself: hands it the active filter and the sorted
+        /// columns, and reloads it when they changed. True when it was reloaded.</summary>
+        bool ApplyServerConfig(VirtualServerModeSource server)
+        {
+            var filter = activeFilterEnabled ? Data.Filtering.CriteriaOperator.Parse(activeFilter) : null;
+            var sorts = Columns.Cast<GridColumn>().Where(c => c.SortOrder != ColumnSortOrder.None).OrderBy(c => c.SortIndex)
+                .Select(c => new ServerModeOrderDescriptor(new Data.Filtering.OperandProperty(c.FieldName), c.SortOrder == ColumnSortOrder.Descending)).ToArray();
+            var cur = server.ConfigurationInfo;
+            string Key(VirtualServerModeConfigurationInfo i) => (i.Filter?.ToString() ?? "") + "|" + string.Join(",", (i.SortInfo ?? new ServerModeOrderDescriptor[0]).Select(d => d.ToString()));
+            var next = new VirtualServerModeConfigurationInfo(filter, sorts.Length == 0 ? null : sorts);
+            if (Key(cur) == Key(next)) return false;
+            if (sorts.Length > 0) StartSorting?.Invoke(this, EventArgs.Empty);
+            server.Refreshed -= OnServerRefreshed;
+            try { server.Apply(next); } finally { server.Refreshed += OnServerRefreshed; }
+            if (sorts.Length > 0) EndSorting?.Invoke(this, EventArgs.Empty);
+            return true;
+        }
+        void OnServerRefreshed(object sender, EventArgs e) { list = ((VirtualServerModeSource)sender).GetList(); Rebuild(false); RaiseAsyncCompleted(); }
         object RowKey(int listIndex) => list[listIndex] is DataRowView drv ? (object)drv.Row : list[listIndex];
         /// <summary>Rows that pass ActiveFilterString (null: no filter). The criteria is evaluated as a DataView
         /// expression against a DataTable source.</summary>
@@ -284,7 +310,8 @@ namespace DevExpress.XtraGrid.Views.Base
             if (GridControl != null) Rebuild(false);
         }
         public void ClearSorting() { BeginUpdate(); foreach (GridColumn c in Columns) c.SortOrder = ColumnSortOrder.None; EndUpdate(); Rebuild(false); }
-        public string ActiveFilterString { get => activeFilter; set { activeFilter = value ?? ""; ColumnFilterChanged?.Invoke(this, EventArgs.Empty); if (GridControl != null) Rebuild(false); } }
+        /// <summary>A new non-empty filter is switched on, as one the user picks in a column filter.</summary>
+        public string ActiveFilterString { get => activeFilter; set { activeFilter = value ?? ""; if (activeFilter.Length > 0) activeFilterEnabled = true; ColumnFilterChanged?.Invoke(this, EventArgs.Empty); if (GridControl != null) Rebuild(false); } }
         public bool ActiveFilterEnabled { get => activeFilterEnabled; set { activeFilterEnabled = value; if (GridControl != null && activeFilter.Length > 0) Rebuild(false); } }
         public Data.Filtering.CriteriaOperator ActiveFilterCriteria { get => Data.Filtering.CriteriaOperator.Parse(activeFilter); set => ActiveFilterString = value?.ToString() ?? ""; }
         public void ClearColumnsFilter() => ActiveFilterString = "";
@@ -441,7 +468,12 @@ namespace DevExpress.XtraGrid.Views.Base
             SelectionChanged?.Invoke(this, new SelectionChangedEventArgs(CollectionChangeAction.Refresh, GridControl.InvalidRowHandle));
         }
         public void MoveFirst() { if (rows.Count > 0) FocusedRowHandle = 0; }
-        public void MoveLast() { if (rows.Count > 0) FocusedRowHandle = rows.Count - 1; }
+        public void MoveLast() { LoadMoreRows(); if (rows.Count > 0) FocusedRowHandle = rows.Count - 1; }
+        /// <summary>For a server-mode source: fetches the next batch, as when the last row comes into view.</summary>
+        internal void LoadMoreRows()
+        {
+            if (DataSource is VirtualServerModeSource vs && vs.MoreRowsAvailable && vs.LoadMore()) { list = vs.GetList(); Rebuild(false); RaiseAsyncCompleted(); }
+        }
         public void MoveNext() { if (focused + 1 < rows.Count) FocusedRowHandle = focused + 1; }
         public void MovePrev() { if (focused > 0) FocusedRowHandle = focused - 1; }
         public void MoveBy(int delta) => FocusedRowHandle = Math.Max(0, Math.Min(rows.Count - 1, focused + delta));
@@ -1001,7 +1033,12 @@ namespace DevExpress.XtraGrid.Views.Grid
             g.KeyPress += (s, e) => RaiseKeyPress(e);
             g.GotFocus += (s, e) => RaiseFocus(true);
             g.LostFocus += (s, e) => RaiseFocus(false);
-            g.Scroll += (s, e) => { if (e.ScrollOrientation == ScrollOrientation.VerticalScroll) RaiseTopRowChanged(); };
+            g.Scroll += (s, e) =>
+            {
+                if (e.ScrollOrientation != ScrollOrientation.VerticalScroll) return;
+                RaiseTopRowChanged();
+                if (g.RowCount > 0 && g.Rows[g.RowCount - 1].Displayed) LoadMoreRows();
+            };
             g.ColumnWidthChanged += (s, e) =>
             {
                 if (syncing || !(e.Column.Tag is GridColumn c)) return;

@@ -63,6 +63,45 @@ namespace DevExpress.XtraTreeList
     }
     public delegate void BeforeExpandEventHandler(object sender, BeforeExpandEventArgs e);
 
+    public class BeforeCollapseEventArgs : NodeEventArgs
+    {
+        public BeforeCollapseEventArgs(TreeListNode node) : base(node) { }
+        public bool CanCollapse { get; set; } = true;
+    }
+    public delegate void BeforeCollapseEventHandler(object sender, BeforeCollapseEventArgs e);
+
+    public class CheckNodeEventArgs : NodeEventArgs
+    {
+        public CheckNodeEventArgs(TreeListNode node, CheckState prevState, CheckState state) : base(node) { PrevState = prevState; State = state; }
+        public CheckState PrevState { get; }
+        public CheckState State { get; set; }
+        public bool CanCheck { get; set; } = true;
+    }
+    public delegate void CheckNodeEventHandler(object sender, CheckNodeEventArgs e);
+
+    /// <summary>Raised before a node's check box is drawn; a handler that draws it itself sets Handled.</summary>
+    public class CustomDrawNodeCheckBoxEventArgs : NodeEventArgs
+    {
+        public CustomDrawNodeCheckBoxEventArgs(TreeListNode node, Graphics graphics, Rectangle bounds) : base(node) { Graphics = graphics; Bounds = bounds; }
+        public Graphics Graphics { get; }
+        public Rectangle Bounds { get; }
+        public bool Handled { get; set; }
+    }
+    public delegate void CustomDrawNodeCheckBoxEventHandler(object sender, CustomDrawNodeCheckBoxEventArgs e);
+
+    /// <summary>The brushes the tree list paints with.</summary>
+    public class TreeListResourceCache
+    {
+        readonly TreeList owner;
+        internal TreeListResourceCache(TreeList owner) { this.owner = owner; }
+        public Brush TreeLineBrush => new SolidBrush(owner.View.LineColor);
+    }
+    public class TreeListViewInfo
+    {
+        internal TreeListViewInfo(TreeList owner) { RC = new TreeListResourceCache(owner); }
+        public TreeListResourceCache RC { get; }
+    }
+
     /// <summary>What lies under a point of a tree list.</summary>
     public class TreeListHitInfo
     {
@@ -108,6 +147,21 @@ namespace DevExpress.XtraTreeList
             View.AfterSelect += (s, e) => { if (!syncing && e.Node?.Tag is TreeListNode n) { FocusedNode = n; if (!Selection.Contains(n)) { Selection.Clear(); Selection.Add(n); } } };
             View.BeforeExpand += (s, e) => { if (e.Node.Tag is TreeListNode n) { var a = new BeforeExpandEventArgs(n); BeforeExpand?.Invoke(this, a); e.Cancel = !a.CanExpand; } };
             View.AfterExpand += (s, e) => { if (e.Node.Tag is TreeListNode n) { n.expanded = true; AfterExpand?.Invoke(this, new NodeEventArgs(n)); } };
+            View.BeforeCollapse += (s, e) => { if (e.Node.Tag is TreeListNode n) { var a = new BeforeCollapseEventArgs(n); BeforeCollapse?.Invoke(this, a); e.Cancel = !a.CanCollapse; } };
+            View.BeforeCheck += (s, e) =>
+            {
+                if (syncing || !(e.Node.Tag is TreeListNode n)) return;
+                var prev = e.Node.Checked ? CheckState.Checked : CheckState.Unchecked;
+                var a = new CheckNodeEventArgs(n, prev, e.Node.Checked ? CheckState.Unchecked : CheckState.Checked);
+                BeforeCheckNode?.Invoke(this, a); e.Cancel = !a.CanCheck;
+            };
+            View.DrawNode += (s, e) =>
+            {
+                e.DrawDefault = true;
+                if (customDrawNodeCheckBox == null || !View.CheckBoxes || !(e.Node.Tag is TreeListNode n)) return;
+                var box = new Rectangle(e.Bounds.Left - 16, e.Bounds.Top, 16, e.Bounds.Height);
+                customDrawNodeCheckBox(this, new CustomDrawNodeCheckBoxEventArgs(n, e.Graphics, box));
+            };
             View.AfterCollapse += (s, e) => { if (e.Node.Tag is TreeListNode n) { n.expanded = false; AfterCollapse?.Invoke(this, new NodeEventArgs(n)); } };
             View.AfterCheck += (s, e) => { if (!syncing && e.Node.Tag is TreeListNode n) { n.check = e.Node.Checked; AfterCheckNode?.Invoke(this, new NodeEventArgs(n)); } };
             View.NodeMouseClick += (s, e) => OnClick(new MouseEventArgs(e.Button, e.Clicks, e.X, e.Y, e.Delta));
@@ -124,6 +178,16 @@ namespace DevExpress.XtraTreeList
         public event NodeEventHandler AfterExpand;
         public event NodeEventHandler AfterCollapse;
         public event NodeEventHandler AfterCheckNode;
+        public event BeforeCollapseEventHandler BeforeCollapse;
+        public event CheckNodeEventHandler BeforeCheckNode;
+        /// <summary>While it has handlers the tree view draws its nodes' text itself, so that they can paint over the check boxes.</summary>
+        public event CustomDrawNodeCheckBoxEventHandler CustomDrawNodeCheckBox
+        {
+            add { customDrawNodeCheckBox += value; View.DrawMode = TreeViewDrawMode.OwnerDrawText; }
+            remove { customDrawNodeCheckBox -= value; if (customDrawNodeCheckBox == null) View.DrawMode = TreeViewDrawMode.Normal; }
+        }
+        CustomDrawNodeCheckBoxEventHandler customDrawNodeCheckBox;
+        public TreeListViewInfo ViewInfo => new TreeListViewInfo(this);
         public TreeListNodes Nodes { get; }
         public TreeListColumnCollection Columns { get; }
         public TreeListMultiSelection Selection { get; }

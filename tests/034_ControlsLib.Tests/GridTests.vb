@@ -43,6 +43,23 @@ Public Class GridTests
         Assert.Equal({"3 Oak St", "5 Elm St", "20 Oak St"}, Order(g))
     End Sub
 
+    <Fact>
+    Public Sub LazyLoad_RunsTheGridFilterOnTheTable()
+        Dim f As New Form With {.Name = "frmLazy"}
+        Dim g As New DJDataGridView With {.Name = "grdLazy"}
+        f.Controls.Add(g)
+        g.UseLazyLoad = True
+        g.Columns.Add(New DataGridViewTextBoxColumn With {.HeaderText = "Address", .Name = "Address"})
+        For Each a In {"1 A St", "2 B St", "13 C St"}
+            g.CreateRow(New Object() {a}, New DJDataGridViewRow())
+        Next
+        g.UpdateLazyLoadGrid()
+        Dim gv = DirectCast(g.MainView, DevExpress.XtraGrid.Views.Grid.GridView)
+        Assert.Equal(3, gv.RowCount)
+        gv.ActiveFilterString = "StartsWith([Address], '1')"
+        Assert.Equal({"1 A St", "13 C St"}, Enumerable.Range(0, gv.RowCount).Select(Function(i) CStr(gv.GetRowCellValue(i, "Address"))))
+    End Sub
+
     <Theory>
     <InlineData("StartsWith([Name], 'Ab')", "Abe,Abby")>
     <InlineData("EndsWith([Name], 'by')", "Abby,Toby")>

@@ -49,7 +49,7 @@ namespace APBusiness.Models.Payments
             {
                 int w = Check.Image.Width;
                 int h = Check.Image.Height;
-                GCwrap.Collect();
+                GC.Collect();
                 img1 = new Bitmap(w, h);
                 Graphics gr = Graphics.FromImage(img1);
                 img1.SetResolution(res, res);

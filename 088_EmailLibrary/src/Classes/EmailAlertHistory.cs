@@ -37,18 +37,18 @@ namespace EmailLibrary.Classes
         /// </summary>
         public EmailAlertHistory(DataRow dr)
         {
-            AlertID = xNullFunctions.iNull(dr["AlertID"], ConvertTypes.NonBoolean);
-            Sender = xNullFunctions.sNull(dr["Sender"], ConvertTypes.NonBoolean);
-            DisplayName = xNullFunctions.sNull(dr["DisplayName"], ConvertTypes.NonBoolean);
-            ReplyTo = xNullFunctions.sNull(dr["ReplyTo"], ConvertTypes.NonBoolean);
-            Priority = xNullFunctions.iNull(dr["Priority"], ConvertTypes.NonBoolean);
-            ReturnReceipt = xNullFunctions.bNull(dr["ReturnReceipt"], ConvertTypes.NonBoolean);
-            Subject = xNullFunctions.sNull(dr["Subject"], ConvertTypes.NonBoolean);
-            Body = xNullFunctions.sNull(dr["Body"], ConvertTypes.NonBoolean);
-            ToSuccess = xNullFunctions.sNull(dr["ToSuccess"], ConvertTypes.NonBoolean);
-            ToFailed = xNullFunctions.sNull(dr["ToFailed"], ConvertTypes.NonBoolean);
-            SMTPServer = xNullFunctions.sNull(dr["SMTPServer"], ConvertTypes.NonBoolean);
-            AuthorName = xNullFunctions.sNull(dr["AuthorName"], ConvertTypes.NonBoolean);
+            AlertID = (int)xNullFunctions.iNull(dr["AlertID"]);
+            Sender = xNullFunctions.sNull(dr["Sender"]);
+            DisplayName = xNullFunctions.sNull(dr["DisplayName"]);
+            ReplyTo = xNullFunctions.sNull(dr["ReplyTo"]);
+            Priority = (int)xNullFunctions.iNull(dr["Priority"]);
+            ReturnReceipt = (bool)xNullFunctions.bNull(dr["ReturnReceipt"]);
+            Subject = xNullFunctions.sNull(dr["Subject"]);
+            Body = xNullFunctions.sNull(dr["Body"]);
+            ToSuccess = xNullFunctions.sNull(dr["ToSuccess"]);
+            ToFailed = xNullFunctions.sNull(dr["ToFailed"]);
+            SMTPServer = xNullFunctions.sNull(dr["SMTPServer"]);
+            AuthorName = xNullFunctions.sNull(dr["AuthorName"]);
         }
         private OleDbParameter[] LoadDBParameters()
         {
@@ -93,7 +93,7 @@ namespace EmailLibrary.Classes
                 {
                     if (AlertID <= 0)
                     {
-                        AlertID = xNullFunctions.iNull(parameters[parameters.Length - 1].Value);
+                        AlertID = (int)xNullFunctions.iNull(parameters[parameters.Length - 1].Value);
                     }
                     return true;
                 }

@@ -133,28 +133,28 @@ namespace EmailLibrary.Classes
         /// </summary>
         public EmailAlertRecipient(DataRow dr)
         {
-            RefID = AlmeVo.xNullFunctions.iNull(dr["RefID"], ConvertTypes.NonBoolean);
-            RefType = (AlmeVo.Enums.ObjectTypes)AlmeVo.xNullFunctions.iNull(dr["RefType"], ConvertTypes.NonBoolean);
-            DisplayName = AlmeVo.xNullFunctions.sNull(dr["DisplayName"], ConvertTypes.NonBoolean);
-            FirstName = AlmeVo.xNullFunctions.sNull(dr["FirstName"], ConvertTypes.NonBoolean);
-            LastName = AlmeVo.xNullFunctions.sNull(dr["LastName"], ConvertTypes.NonBoolean);
+            RefID = (int)AlmeVo.xNullFunctions.iNull(dr["RefID"]);
+            RefType = (AlmeVo.Enums.ObjectTypes)AlmeVo.xNullFunctions.iNull(dr["RefType"]);
+            DisplayName = AlmeVo.xNullFunctions.sNull(dr["DisplayName"]);
+            FirstName = AlmeVo.xNullFunctions.sNull(dr["FirstName"]);
+            LastName = AlmeVo.xNullFunctions.sNull(dr["LastName"]);
             UnitAddress = new Address()
                 {
-                    Address1 = AlmeVo.xNullFunctions.sNull(dr["Address1"], ConvertTypes.NonBoolean),
-                    Address2 = AlmeVo.xNullFunctions.sNull(dr["Address2"], ConvertTypes.NonBoolean),
-                    City = AlmeVo.xNullFunctions.sNull(dr["City"], ConvertTypes.NonBoolean),
-                    State = AlmeVo.xNullFunctions.sNull(dr["State"], ConvertTypes.NonBoolean),
-                    Zip = AlmeVo.xNullFunctions.sNull(dr["ZipCode"], ConvertTypes.NonBoolean),
-                    UnitNumber = AlmeVo.xNullFunctions.sNull(dr["UnitNumber"], ConvertTypes.NonBoolean),
-                    Country = AlmeVo.xNullFunctions.sNull(dr["Country"], ConvertTypes.NonBoolean)
+                    Address1 = AlmeVo.xNullFunctions.sNull(dr["Address1"]),
+                    Address2 = AlmeVo.xNullFunctions.sNull(dr["Address2"]),
+                    City = AlmeVo.xNullFunctions.sNull(dr["City"]),
+                    State = AlmeVo.xNullFunctions.sNull(dr["State"]),
+                    Zip = AlmeVo.xNullFunctions.sNull(dr["ZipCode"]),
+                    UnitNumber = AlmeVo.xNullFunctions.sNull(dr["UnitNumber"]),
+                    Country = AlmeVo.xNullFunctions.sNull(dr["Country"])
                 };
             if (dr.Table.Columns.Contains("LotNumber"))
             {
-                LotNumber = AlmeVo.xNullFunctions.sNull(dr["LotNumber"], ConvertTypes.NonBoolean);
+                LotNumber = AlmeVo.xNullFunctions.sNull(dr["LotNumber"]);
             }
-            ClientName = AlmeVo.xNullFunctions.sNull(dr["ClientName"], ConvertTypes.NonBoolean);
+            ClientName = AlmeVo.xNullFunctions.sNull(dr["ClientName"]);
             // Set before LoadEmails, which splits this value and then replaces it.
-            EmailString = AlmeVo.xNullFunctions.sNull(dr["Emails"], ConvertTypes.NonBoolean);
+            EmailString = AlmeVo.xNullFunctions.sNull(dr["Emails"]);
             if (dr.Table.Columns.Contains("Manager"))
             {
                 Manager = AlmeVo.xNullFunctions.sNull(dr["Manager"]);

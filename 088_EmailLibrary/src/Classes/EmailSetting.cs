@@ -95,7 +95,7 @@ namespace EmailLibrary.Classes
         public int EmployeeID { get; set; }
         public int CustomerID { get; set; }
         /// <summary>
-        /// NEW until saved or loaded from a row, then SAVED.
+        /// New until saved or loaded from a row, then NoChange.
         /// </summary>
         public ObjectStates State;
         /// <summary>
@@ -111,7 +111,7 @@ namespace EmailLibrary.Classes
         /// </summary>
         public EmailSetting()
         {
-            this.State = ObjectStates.NEW;
+            this.State = ObjectStates.New;
             this.FromDomain = "@notifications.example";
         }
         /// <summary>
@@ -119,9 +119,9 @@ namespace EmailLibrary.Classes
         /// </summary>
         public EmailSetting(DataRow dr)
         {
-            this.EmailSettingID = AlmeVo.xNullFunctions.iNull(dr["EmailSettingID"]);
-            this.IsGlobal = AlmeVo.xNullFunctions.bNull(dr["IsGlobal"]);
-            this.ClientID = AlmeVo.xNullFunctions.iNull(dr["ClientID"]);
+            this.EmailSettingID = (int)AlmeVo.xNullFunctions.iNull(dr["EmailSettingID"]);
+            this.IsGlobal = (bool)AlmeVo.xNullFunctions.bNull(dr["IsGlobal"]);
+            this.ClientID = (int)AlmeVo.xNullFunctions.iNull(dr["ClientID"]);
             this.EmailType = (Email.EmailSettingTypes)AlmeVo.xNullFunctions.iNull(dr["EmailType"]);
             this.FromEmail = AlmeVo.xNullFunctions.sNull(dr["FromEmail"]);
             this.FromDomain = AlmeVo.xNullFunctions.sNull(dr["FromDomain"]);
@@ -131,11 +131,11 @@ namespace EmailLibrary.Classes
             this.CcAddressString = AlmeVo.xNullFunctions.sNull(dr["CcAddresses"]);
             this.Subject = AlmeVo.xNullFunctions.sNull(dr["Subject"]);
             this.Body = AlmeVo.xNullFunctions.sNull(dr["Body"]);
-            this.ReturnReceipt = AlmeVo.xNullFunctions.bNull(dr["ReturnReceipt"]);
-            this.EmployeeID = AlmeVo.xNullFunctions.iNull(dr["EmployeeID"]);
-            this.UseManager = AlmeVo.xNullFunctions.bNull(dr["UseManager"]);
-            this.CustomerID = AlmeVo.xNullFunctions.iNull(dr["CustomerID"]);
-            this.State = ObjectStates.SAVED;
+            this.ReturnReceipt = (bool)AlmeVo.xNullFunctions.bNull(dr["ReturnReceipt"]);
+            this.EmployeeID = (int)AlmeVo.xNullFunctions.iNull(dr["EmployeeID"]);
+            this.UseManager = (bool)AlmeVo.xNullFunctions.bNull(dr["UseManager"]);
+            this.CustomerID = (int)AlmeVo.xNullFunctions.iNull(dr["CustomerID"]);
+            this.State = ObjectStates.NoChange;
         }
         public EmailSetting(int _typ, bool _global, int _empId)
         {
@@ -143,7 +143,7 @@ namespace EmailLibrary.Classes
             this.IsGlobal = _global;
             this.EmployeeID = _empId;
             this.FromDomain = "@notifications.example";
-            this.State = ObjectStates.NEW;
+            this.State = ObjectStates.New;
         }
 
         private OleDbParameter[] LoadDBParameters()
@@ -189,7 +189,7 @@ namespace EmailLibrary.Classes
                     {
                         this.EmailSettingID = (int)parameters[parameters.Length - 1].Value;
                     }
-                    this.State = ObjectStates.SAVED;
+                    this.State = ObjectStates.NoChange;
                     return true;
                 }
             }

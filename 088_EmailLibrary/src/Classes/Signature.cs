@@ -30,12 +30,12 @@ namespace EmailLibrary.Classes
         }
         public Signature(System.Data.DataRow dr)
         {
-            this.SignatureID = AlmeVo.xNullFunctions.iNull(dr["SignatureID"]);
-            this.EmployeeID = AlmeVo.xNullFunctions.iNull(dr["EmployeeID"]);
+            this.SignatureID = (int)AlmeVo.xNullFunctions.iNull(dr["SignatureID"]);
+            this.EmployeeID = (int)AlmeVo.xNullFunctions.iNull(dr["EmployeeID"]);
             this.Name = AlmeVo.xNullFunctions.sNull(dr["Name"]);
             this.RTF = AlmeVo.xNullFunctions.sNull(dr["RTF"]);
-            this.IsDefault = AlmeVo.xNullFunctions.bNull(dr["IsDefault"]);
-            this.AutoAdd = AlmeVo.xNullFunctions.bNull(dr["AutoAdd"]);
+            this.IsDefault = (bool)AlmeVo.xNullFunctions.bNull(dr["IsDefault"]);
+            this.AutoAdd = (bool)AlmeVo.xNullFunctions.bNull(dr["AutoAdd"]);
         }
 
         private OleDbParameter[] LoadDBParameters()
@@ -88,8 +88,8 @@ namespace EmailLibrary.Classes
         /// </summary>
         public bool Delete(CaliberData.Data _dt, ref string eMsg)
         {
-            string parseSQL = "EXEC DeleteObject 94, " + AlmeVo.xNullFunctions.iNull(this.SignatureID, AlmeVo.Enums.ConvertTypes.NonBoolean)?.ToString() +
-                ", " + AlmeVo.xNullFunctions.iNull(this.EmployeeID, AlmeVo.Enums.ConvertTypes.NonBoolean)?.ToString();
+            string parseSQL = "EXEC DeleteObject 94, " + AlmeVo.xNullFunctions.iNull(this.SignatureID)?.ToString() +
+                ", " + AlmeVo.xNullFunctions.iNull(this.EmployeeID)?.ToString();
             return _dt.ExecuteSQL(parseSQL, ref eMsg, null);
         }
     }

@@ -157,9 +157,9 @@ namespace CommonClasses {
             // report types give just "Unnamed Report - ".
             if (retStr == "") {
                 retStr = "Unnamed Report - ";
-                if (ReportType == EmailReportTypes.Alerts) {
+                if (ReportType == EmailReportTypes.EmailAlert) {
                     retStr += "Email Alert";
-                } else if (ReportType == EmailReportTypes.Statements) {
+                } else if (ReportType == EmailReportTypes.StatementEmails) {
                     retStr += "Statements";
                 }
             }

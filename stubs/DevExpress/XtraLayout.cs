@@ -1,0 +1,154 @@
+// Stand-in for the DevExpress WinForms suite: DevExpress.XtraLayout (layout control, groups, items) and the
+// style-controller link editors keep to it. Only the members the project's files call. The layout control
+// places each item's control where the Designer put the item (inside the groups' indents, below or beside the
+// item's caption), draws the captions and the bordered groups' frames; a group's Enabled/Visible reach its controls.
+using System;
+using System.Collections;
+using System.Collections.Generic;
+using System.ComponentModel;
+using System.Drawing;
+using System.Windows.Forms;
+using DevExpress.Utils;
+
+namespace DevExpress.Utils
+{
+    public enum Locations { Default = 0, Top, Bottom, Left, Right }
+}
+
+namespace DevExpress.XtraEditors
+{
+    /// <summary>What an editor's StyleController names (a layout control or a style controller).</summary>
+    public interface IStyleController { }
+}
+
+namespace DevExpress.XtraLayout
+{
+    public enum SizeConstraintsType { Default = 0, SupportHorzAlignment, Custom }
+
+    /// <summary>An item of a layout: where it stands in its group, its caption and how that is shown.</summary>
+    public class BaseLayoutItem : Component, ISupportInitialize
+    {
+        bool enabled = true, visible = true;
+        internal LayoutControlGroup Parent;
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() => Owner?.UpdateLayout();
+        public string Name { get; set; } = "";
+        public string Text { get; set; } = "";
+        public bool TextVisible { get; set; } = true;
+        public Size TextSize { get; set; }
+        public Locations TextLocation { get; set; }
+        public Point Location { get; set; }
+        public Size Size { get; set; }
+        public Size MinSize { get; set; }
+        public Size MaxSize { get; set; }
+        public SizeConstraintsType SizeConstraintsType { get; set; }
+        public bool AllowHotTrack { get; set; } = true;
+        public object Tag { get; set; }
+        public bool Enabled { get => enabled && (Parent == null || Parent.Enabled); set { enabled = value; Owner?.UpdateLayout(); } }
+        public bool Visible { get => visible && (Parent == null || Parent.Visible); set { visible = value; Owner?.UpdateLayout(); } }
+        internal virtual LayoutControl Owner => Parent?.Owner;
+    }
+
+    /// <summary>An item that holds a control.</summary>
+    public class LayoutControlItem : BaseLayoutItem
+    {
+        public Control Control { get; set; }
+    }
+
+    /// <summary>An item that holds nothing: space between others.</summary>
+    public class EmptySpaceItem : BaseLayoutItem
+    {
+        public EmptySpaceItem() { TextVisible = false; }
+    }
+
+    public class LayoutGroupItemCollection : IEnumerable<BaseLayoutItem>, IEnumerable
+    {
+        readonly LayoutControlGroup owner;
+        readonly List<BaseLayoutItem> list = new List<BaseLayoutItem>();
+        internal LayoutGroupItemCollection(LayoutControlGroup owner) { this.owner = owner; }
+        public int Count => list.Count;
+        public BaseLayoutItem this[int index] => list[index];
+        public void Add(BaseLayoutItem item) { item.Parent = owner; list.Add(item); owner.Owner?.UpdateLayout(); }
+        public void AddRange(BaseLayoutItem[] items) { foreach (var i in items) Add(i); }
+        public void Remove(BaseLayoutItem item) { if (list.Remove(item)) { item.Parent = null; owner.Owner?.UpdateLayout(); } }
+        public IEnumerator<BaseLayoutItem> GetEnumerator() => list.GetEnumerator();
+        IEnumerator IEnumerable.GetEnumerator() => list.GetEnumerator();
+    }
+
+    /// <summary>A group of items; with its borders shown it has a framed caption, else only indents (when enabled).</summary>
+    public class LayoutControlGroup : BaseLayoutItem
+    {
+        internal LayoutControl Root;
+        public LayoutControlGroup() { Items = new LayoutGroupItemCollection(this); }
+        public LayoutGroupItemCollection Items { get; }
+        public bool GroupBordersVisible { get; set; } = true;
+        public DefaultBoolean EnableIndentsWithoutBorders { get; set; }
+        internal override LayoutControl Owner => Root ?? Parent?.Owner;
+        /// <summary>The indents around the group's items: left, top, right, bottom.</summary>
+        internal Padding Indents => GroupBordersVisible ? new Padding(12, 30, 12, 12)
+            : EnableIndentsWithoutBorders == DefaultBoolean.True ? new Padding(10) : Padding.Empty;
+    }
+
+    /// <summary>A control that lays out the controls it holds through the items of its Root group.</summary>
+    public class LayoutControl : Control, ISupportInitialize, DevExpress.XtraEditors.IStyleController
+    {
+        LayoutControlGroup root;
+        int initCount;
+        readonly List<Label> captions = new List<Label>();
+        readonly List<Tuple<Rectangle, string>> frames = new List<Tuple<Rectangle, string>>();
+        public LayoutControl() { SetStyle(ControlStyles.ResizeRedraw | ControlStyles.OptimizedDoubleBuffer, true); }
+        void ISupportInitialize.BeginInit() => initCount++;
+        void ISupportInitialize.EndInit() { if (initCount > 0) initCount--; UpdateLayout(); }
+        public LayoutControlGroup Root
+        {
+            get => root;
+            set { if (root != null) root.Root = null; root = value; if (root != null) root.Root = this; UpdateLayout(); }
+        }
+        /// <summary>Places every item's control at its item's place and shows the items' captions.</summary>
+        public void UpdateLayout()
+        {
+            if (initCount > 0 || root == null) return;
+            foreach (var l in captions) { Controls.Remove(l); l.Dispose(); }
+            captions.Clear(); frames.Clear();
+            Place(root, Point.Empty);
+            Invalidate();
+        }
+        void Place(LayoutControlGroup group, Point origin)
+        {
+            var ind = group.Indents;
+            var inner = new Point(origin.X + group.Location.X + ind.Left, origin.Y + group.Location.Y + ind.Top);
+            if (group.GroupBordersVisible && group != root)
+                frames.Add(Tuple.Create(new Rectangle(new Point(origin.X + group.Location.X, origin.Y + group.Location.Y), group.Size), group.Text));
+            foreach (var item in group.Items)
+            {
+                if (item is LayoutControlGroup g) { Place(g, inner); continue; }
+                var r = new Rectangle(new Point(inner.X + item.Location.X, inner.Y + item.Location.Y), item.Size);
+                r.Inflate(-2, -2);
+                if (item.TextVisible && item.Text.Length > 0)
+                {
+                    var t = item.TextSize.IsEmpty ? TextRenderer.MeasureText(item.Text, Font) : item.TextSize;
+                    var cap = new Label { Text = item.Text, AutoSize = false, BackColor = Color.Transparent, Enabled = item.Enabled, Visible = item.Visible };
+                    if (item.TextLocation == Locations.Top) { cap.Bounds = new Rectangle(r.X, r.Y, r.Width, t.Height); r.Y += t.Height + 3; r.Height -= t.Height + 3; }
+                    else { cap.Bounds = new Rectangle(r.X, r.Y, t.Width, Math.Max(t.Height, r.Height)); r.X += t.Width + 5; r.Width -= t.Width + 5; }
+                    captions.Add(cap); Controls.Add(cap);
+                }
+                if (item is LayoutControlItem li && li.Control != null)
+                {
+                    li.Control.Bounds = r;
+                    li.Control.Enabled = item.Enabled;
+                    li.Control.Visible = item.Visible;
+                }
+            }
+        }
+        protected override void OnPaint(PaintEventArgs e)
+        {
+            base.OnPaint(e);
+            foreach (var f in frames)
+            {
+                var r = f.Item1; r.Width -= 1; r.Height -= 1;
+                e.Graphics.DrawRectangle(SystemPens.ControlDark, r);
+                TextRenderer.DrawText(e.Graphics, f.Item2, Font, new Rectangle(r.X + 6, r.Y + 6, r.Width - 12, 18), ForeColor, TextFormatFlags.Left);
+            }
+        }
+    }
+}

@@ -1,0 +1,70 @@
+Imports System.Data.OleDb
+Imports AlmeVo
+Imports AlmeVo.Enums
+Imports Xunit
+
+' The local database the direct connection reaches (stubs/OleDb): started by
+' stubs/OleDb/start-db.sh unless CALIBER_PGSQL already names one.
+Public Class LocalDatabase
+    Public ReadOnly Data As CaliberData.Data
+
+    Public Sub New()
+        If String.IsNullOrEmpty(Environment.GetEnvironmentVariable("CALIBER_PGSQL")) Then
+            Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
+            Do Until IO.File.Exists(IO.Path.Combine(dir, "stubs/OleDb/start-db.sh"))
+                dir = IO.Path.GetDirectoryName(dir.TrimEnd("/"c))
+            Loop
+            Dim p As Process = Process.Start(New ProcessStartInfo("bash", IO.Path.Combine(dir, "stubs/OleDb/start-db.sh")) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim line As String = p.StandardOutput.ReadToEnd().Trim()
+            p.WaitForExit()
+            Environment.SetEnvironmentVariable("CALIBER_PGSQL", line.Substring(line.IndexOf("'"c) + 1).TrimEnd("'"c))
+        End If
+        If Not LoggingService.LogService.IsInitialized Then LoggingService.LogService.InitSerilog("test", Function(k) Nothing)
+        Data = New CaliberData.Data("Provider=SQLOLEDB;Server=sqlhost.example;Database=CALIBER;UID=caliber;PWD=pw", "http:////wsCaliber.asmx", ConnectionTypes.DirectOnly)
+        Dim er As String = ""
+        Assert.True(Data.ExecuteSQL("DROP TABLE IF EXISTS test_units; CREATE TABLE test_units (id int, name varchar(40))", er), er)
+    End Sub
+End Class
+
+' The data layer's direct calls, each opening an OleDbConnection on the local database.
+Public Class DirectDataTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private ReadOnly mData As CaliberData.Data
+
+    Public Sub New(db As LocalDatabase)
+        mData = db.Data
+    End Sub
+
+    <Fact>
+    Public Sub ParameterisedInsert_IsReadBackByScalarAndFill()
+        Dim er As String = ""
+        Dim pars As New List(Of OleDbParameter) From {BuildParam.BuildParam(OleDbType.Integer, 7, "@id"), BuildParam.BuildParam(OleDbType.VarChar, "Lot 7", "@name")}
+        Assert.True(mData.ExecuteSQL("INSERT INTO test_units (id, name) VALUES (@id, '@name')", er, pars), er)
+
+        Dim id As Long
+        Assert.True(mData.SelectScalarInteger("SELECT id FROM test_units WHERE name = 'Lot 7'", id, er), er)
+        Assert.Equal(7L, id)
+        Dim ds As New DataSet
+        Assert.True(mData.SelectFill("SELECT id, name FROM test_units WHERE id = 7", "Units", ds, er), er)
+        Assert.Equal("Lot 7", ds.Tables("Units").Rows.Cast(Of DataRow).Single()("Name"))
+    End Sub
+
+    ' A stored procedure gets its inputs in order and hands its outputs back in the caller's parameters.
+    <Fact>
+    Public Sub StoredProcedure_FillsOutputParameters()
+        Dim er As String = ""
+        Assert.True(mData.ExecuteSQL("CREATE OR REPLACE FUNCTION test_addup(a int, b int, OUT total int) AS 'SELECT a + b' LANGUAGE sql", er), er)
+        Dim pars() As OleDbParameter = {BuildParam.BuildParam(OleDbType.Integer, 2, "@a"), BuildParam.BuildParam(OleDbType.Integer, "3", "@b"),
+                                        BuildParam.BuildParam(OleDbType.Integer, 0, "@total", ParameterDirection.Output)}
+        Assert.True(mData.ExecuteSP("test_addup", pars, er), er)
+        Assert.Equal(5, pars(2).Value)
+    End Sub
+
+    <Fact>
+    Public Sub FaultySql_ComesBackAsDataException()
+        Dim er As String = ""
+        Assert.False(mData.ExecuteSQL("INSERT INTO no_such_table VALUES (1)", er))
+        Assert.StartsWith("Data Exception: ", er)
+    End Sub
+End Class
