@@ -54,7 +54,9 @@ namespace SendGridLibraryStandard
         /// The key is fixed at construction, so every call on an instance reuses the same cached
         /// client.
         /// </summary>
-        private SendGridClient GetClient() => _clientCache.GetOrAdd(_apiKey, k => new SendGridClient(k));
+        // The setting SENDGRID_HOST (an environment variable) points the client at another host,
+        // such as a service on this machine; unset, the client's own default host is used.
+        private SendGridClient GetClient() => _clientCache.GetOrAdd(_apiKey, k => new SendGridClient(k, Environment.GetEnvironmentVariable("SENDGRID_HOST")));
 
         private static SendGrid.Helpers.Mail.MailSettings DefaultMailSettings => _defaultMailSettings.Value;
 

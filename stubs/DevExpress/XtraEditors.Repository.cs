@@ -229,6 +229,9 @@ namespace DevExpress.XtraEditors.Repository
             if (MaxValue > DateTime.MinValue && d > MaxValue) return MaxValue;
             return d;
         }
+        /// <summary>NullDate is shown as NullText.</summary>
+        public override string GetDisplayText(object editValue) =>
+            editValue is DateTime d && NullDate != DateTime.MinValue && d == NullDate ? RaiseCustomDisplayText(editValue, NullText ?? "") : base.GetDisplayText(editValue);
         public override BaseEdit CreateEditor() { var e = new DateEdit(); e.Properties.Assign(this); return e; }
         public override void Assign(RepositoryItem item)
         {

@@ -441,11 +441,7 @@ namespace DevExpress.XtraEditors
                 if (s.Trim().Length == 0) return null;
                 return DateTime.TryParse(s, CultureInfo.CurrentCulture, DateTimeStyles.None, out var d) ? (object)d : EditValue;
             }
-            if (value is DateTime dt)
-            {
-                if (Properties.NullDate != DateTime.MinValue && dt == Properties.NullDate) return null;
-                return Properties.EditValueMinMaxValue(dt);
-            }
+            if (value is DateTime dt) return Properties.EditValueMinMaxValue(dt);
             return value;
         }
         protected override object ParseText(string text)

@@ -53,6 +53,17 @@ namespace APBusiness.Tests
         }
 
         [Fact]
+        public void VoidedCheckIsDrawnOnACheckSizedPage()
+        {
+            using (var img = new APBusiness.Models.Payments.CheckPage(1, 300, 2).VoidedCheckImage(300))
+            {
+                Assert.Equal(2550, img.Width);
+                Assert.Equal(1100, img.Height);
+                Assert.Equal(300f, img.HorizontalResolution);
+            }
+        }
+
+        [Fact]
         public void RecurrenceNumbersArePadded()
         {
             Assert.Equal("0042", new Recurrence { Sequence = 41 }.GetNextSequenceNumber());

@@ -53,6 +53,19 @@ Public Class ControlTests
         Assert.Equal(accepted, New IntegerBox().Press(key))
     End Sub
 
+    <Theory>
+    <InlineData(Nothing, "1900-01-01")>
+    <InlineData("1850-05-05", "1900-01-01")>
+    <InlineData("0001-01-01", "today")>
+    <InlineData("2024-03-01", "2024-03-01")>
+    Public Sub DatePicker_StoresEmptyAndOldDatesAsNullDate(given As String, expected As String)
+        Dim dp As New BMDatePicker()
+        dp.EditValue = If(given Is Nothing, Nothing, CObj(Date.Parse(given, Globalization.CultureInfo.InvariantCulture)))
+        Dim want = If(expected = "today", Date.Today, Date.Parse(expected, Globalization.CultureInfo.InvariantCulture))
+        Assert.Equal(want, dp.Value)
+        Assert.Equal(expected = "1900-01-01", dp.Text.Trim() = "")
+    End Sub
+
     <Fact>
     Public Sub CheckedList_KeepsOneCheckFlagPerItem()
         Dim clb As New TGCheckedListBox()
@@ -67,6 +80,20 @@ Public Class ControlTests
         DirectCast(clb.Controls(0), CheckedListBox).SetItemChecked(0, True)
         Assert.True(raised)
         Assert.Equal({"a", "c"}, clb.CheckedItems().Cast(Of Object)().ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub TreeView_ListsAllNodesAndKeepsOneSelected()
+        Dim tv As New DJTreeView()
+        Dim root = tv.AppendNode(New Object() {"root"}, -1)
+        Dim child = tv.AppendNode(New Object() {"child"}, root.Id)
+        Dim other = tv.AppendNode(New Object() {"other"}, -1)
+        Assert.Equal({root, child, other}, tv.Nodes.ToArray())
+        tv.SelectedNode = child
+        tv.SelectedNode = other
+        Assert.Same(other, tv.SelectedNode)
+        Assert.Equal(1, tv.Selection.Count)
+        Assert.Same(other, tv.FocusedNode)
     End Sub
 
     <Fact>

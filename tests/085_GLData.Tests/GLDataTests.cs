@@ -1,5 +1,6 @@
-using System.Data;
-using Caliber.Models.General;
+using System;
+using APStatic.Enums;
+using Caliber.GLModels;
 using GLData;
 using Xunit;
 
@@ -14,13 +15,14 @@ namespace GLData.Tests
         }
 
         [Fact]
-        public void TransactionIsLoadedByItsID()
+        public void FailedSaveIsReportedNotThrown()
         {
-            var p = new LoadFunctionsData(new UserConnection("", "", 5, 3, "ann", "", "Ann")).GetParams_LoadGLTransactionFromID(12);
-            var only = Assert.Single(p);
-            Assert.Equal("@GLTransactionID", only.ParameterName);
-            Assert.Equal(12, only.Value);
-            Assert.Equal(ParameterDirection.Input, only.Direction);
+            var save = new SaveFunctionsData(new GLGenericConnectionInfo("", "", 5, 3, "ann", "", "Ann"));
+            int id = 7;
+            string msg = "";
+            Assert.False(save.SaveGLRecord(0, 1, 12, 7, DateTime.Today, APEnums.GLSources.AP, true, 10m, 0, "d", false, 0, "", false, ref id, ref msg));
+            Assert.Equal("Error saving GL Entry to the database.", msg);
+            Assert.Equal(7, id);
         }
     }
 }
