@@ -375,8 +375,8 @@ Public Class UnitAccount
 
     Public Sub New(ByVal dr As DataRow, ByVal sconnstr As String, ByVal wsurl As String, ByVal cntyp As AlmeVo.Enums.ConnectionTypes, ByVal UserRefID As Integer)
         ' Replaces the shared global data connection, which affects every other object that uses
-        ' SharedObjects.Globals.DT afterwards.
-        SharedObjects.Globals.DT = New CaliberData.Data(sconnstr, wsurl, cntyp)
+        ' Globals.DT afterwards.
+        Globals.DT = New CaliberData.Data(sconnstr, wsurl, cntyp)
         mUserRefID = UserRefID
         LoadUnitAccount(dr, False)
     End Sub
@@ -460,13 +460,13 @@ Public Class UnitAccount
         Dim ds As New DataSet
         Dim sSQL As String = ""
         sSQL = "EXEC LoadPrimaryContact " & AlmeVo.xNullFunctions.iNull(mID, 1, True)
-        If SharedObjects.Globals.DT.SelectFill(sSQL, "PC", ds, eMsg) = False Then
+        If Globals.DT.SelectFill(sSQL, "PC", ds, eMsg) = False Then
             MsgBox(eMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
         Else
             ' Only the first returned row is used. With no rows, both primary fields keep their
             ' previous values.
             For Each dr As DataRow In ds.Tables("PC").Rows
-                Dim objContact = New Contact(New CaliberData.ConnectionParameters(SharedObjects.Globals.DT.ConnectionString, SharedObjects.Globals.DT.URL, SharedObjects.Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), dr, False)
+                Dim objContact = New Contact(New CaliberData.ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), dr, False)
                 Dim objUAC As New UnitAccountContact
                 objUAC.Contact = objContact
                 If dr.Table.Columns.Contains("UnitAccountContactID") = True Then objUAC.UnitAccountContactID = xNullFunctions.iNull(dr("UnitAccountContactID"))
@@ -487,11 +487,11 @@ Public Class UnitAccount
         ' Cleared before the query, so a failed load leaves the list empty.
         mContacts.Clear()
         sSQL = "EXEC LoadUnitAccountContacts " & xNullFunctions.iNull(mID, 1, True)
-        If SharedObjects.Globals.DT.SelectFill(sSQL, "PC", ds, eMsg) = False Then
+        If Globals.DT.SelectFill(sSQL, "PC", ds, eMsg) = False Then
             MsgBox(eMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
         Else
             For Each dr As DataRow In ds.Tables("PC").Rows
-                Dim objContact = New Contact(New CaliberData.ConnectionParameters(SharedObjects.Globals.DT.ConnectionString, SharedObjects.Globals.DT.URL, SharedObjects.Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), dr, False)
+                Dim objContact = New Contact(New CaliberData.ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), dr, False)
 
                 mContacts.Add(objContact)
             Next
@@ -504,7 +504,7 @@ Public Class UnitAccount
             Dim ds As New DataSet
             Dim sSQL As String = ""
             sSQL = "EXEC LoadUnit " & xNullFunctions.iNull(mUnitID, 1, True)
-            Call SharedObjects.Globals.DT.SelectFill(sSQL, "Unit", ds, eMsg)
+            Call Globals.DT.SelectFill(sSQL, "Unit", ds, eMsg)
             For Each dr As DataRow In ds.Tables("Unit").Rows
                 mUnit = New Unit(dr, False)
                 Exit For
@@ -517,7 +517,7 @@ Public Class UnitAccount
         ' Cleared before the query, so a failed load leaves the list empty.
         mEmergencyContacts.Clear()
         sSQL = "EXEC LoadEmergencyContacts " & xNullFunctions.iNull(mID, 1, True)
-        If SharedObjects.Globals.DT.SelectFill(sSQL, "EC", ds, eMsg) = False Then
+        If Globals.DT.SelectFill(sSQL, "EC", ds, eMsg) = False Then
             MsgBox(eMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
         Else
             For Each dr As DataRow In ds.Tables("EC").Rows
@@ -534,9 +534,9 @@ Public Class UnitAccount
         lsSQL = "EXEC LoadLateFeeExceptions2 " & AlmeVo.xNullFunctions.iNull(mID, 1, True)
         ' Exceptions are added only if both queries succeed. Any failure leaves the list empty and
         ' shows no message.
-        If SharedObjects.Globals.DT.SelectFill(lsSQL, "EX", lsds, eMsg) Then
+        If Globals.DT.SelectFill(lsSQL, "EX", lsds, eMsg) Then
             lsSQL = "EXEC LoadExceptionLinks " & AlmeVo.xNullFunctions.iNull(mID, 1, True)
-            If SharedObjects.Globals.DT.SelectFill(lsSQL, "Link", lsds, eMsg) Then
+            If Globals.DT.SelectFill(lsSQL, "Link", lsds, eMsg) Then
                 For Each ldr As DataRow In lsds.Tables("EX").Rows
                     ' Each exception receives the whole dataset so it can reach the "Link" table
                     ' loaded into it alongside "EX".
@@ -552,7 +552,7 @@ Public Class UnitAccount
 
         ' If this fails, a message box is shown and no documents, notes or emergency contacts are
         ' written.
-        If Not SharedObjects.Globals.DT.ExecuteSP("SaveUnitAccount", mParams, eMsg) Then
+        If Not Globals.DT.ExecuteSP("SaveUnitAccount", mParams, eMsg) Then
             MsgBox(eMsg, MsgBoxStyle.Exclamation, "Save Error")
             Return False
         Else
@@ -570,7 +570,7 @@ Public Class UnitAccount
                 Dim dStartDateN As Date = New Date(dtDNI.Year, dtDNI.Month, 1, 0, 0, 0)
                 Dim dEndDateN As Date = DateAdd(DateInterval.Minute, -1, DateAdd(DateInterval.Month, 1, dStartDateN))
                 SQL = "EXEC UpdateNextDuesAmounts " & AlmeVo.xNullFunctions.iNull(mID, 1, True) & ", " & AlmeVo.xNullFunctions.iNull(mClientID, 1, True) & ", " & AlmeVo.xNullFunctions.dNull(dStartDateN, 1, True) & ", " & AlmeVo.xNullFunctions.dNull(dEndDateN, 1, True)
-                SharedObjects.Globals.DT.ExecuteSQL(SQL, eMsg)
+                Globals.DT.ExecuteSQL(SQL, eMsg)
             End If
 
             ' save docs
@@ -582,10 +582,10 @@ Public Class UnitAccount
 
                 Select Case docState
                     Case Enums.ObjectStates.Insert, Enums.ObjectStates.Update
-                        Call doc.Save(New CaliberData.ConnectionParameters(SharedObjects.Globals.DT.ConnectionString, SharedObjects.Globals.DT.URL, SharedObjects.Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), eMsg)
+                        Call doc.Save(New CaliberData.ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), eMsg)
 
                     Case Enums.ObjectStates.Delete
-                        Call doc.Delete(New CaliberData.ConnectionParameters(SharedObjects.Globals.DT.ConnectionString, SharedObjects.Globals.DT.URL, SharedObjects.Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), eMsg)
+                        Call doc.Delete(New CaliberData.ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), eMsg)
 
                 End Select
             Next
@@ -630,7 +630,7 @@ Public Class UnitAccount
             ' Only AccountNumber2 goes through the ? placeholder. The ID is inserted into the SQL
             ' text.
             sSQL = "UPDATE UnitAccounts SET AccountNumber2 = ? WHERE UnitAccountID = " & AlmeVo.xNullFunctions.iNull(mID, 1, True)
-            If SharedObjects.Globals.DT.ExecuteSQL(sSQL, eMsg, sqlParams) = False Then Return False
+            If Globals.DT.ExecuteSQL(sSQL, eMsg, sqlParams) = False Then Return False
         Catch ex As Exception
             eMsg = ex.Message
             Return False
@@ -642,7 +642,7 @@ Public Class UnitAccount
         ' Deletion goes through the generic DeleteObject procedure, keyed by object type, account
         ' ID and user reference.
         sSQL = "EXEC DeleteObject " & AlmeVo.xNullFunctions.iNull(Enums.ObjectTypes.UnitAccount, 1, True) & ", " & AlmeVo.xNullFunctions.iNull(mID, 1, True) & ", " & AlmeVo.xNullFunctions.iNull(mUserRefID, 1, True)
-        If Not SharedObjects.Globals.DT.ExecuteSQL(sSQL, eMsg) = True Then
+        If Not Globals.DT.ExecuteSQL(sSQL, eMsg) = True Then
             Return False
         End If
         Return True

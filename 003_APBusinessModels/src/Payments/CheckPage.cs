@@ -12,6 +12,8 @@ namespace APBusiness.Models.Payments
         #region --constructors--
         public CheckPage()
         {
+            Check = new PaymentImage();
+            Stub = new PaymentImage();
         }
 
         /// <summary>
@@ -20,7 +22,7 @@ namespace APBusiness.Models.Payments
         /// horizontal and vertical DPI.
         /// </summary>
         public CheckPage(int d, int res, int pn)
-            : base()
+            : this()
         {
             if (d == 0)
             {

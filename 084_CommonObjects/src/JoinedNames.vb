@@ -1,0 +1,86 @@
+Imports System.Data.OleDb
+Imports AlmeVo
+
+' The files of this part call these names through this part's own Globals and Functions modules,
+' and call BuildParam bare, while what they name stands elsewhere: SharedObjects.Globals (gUsr,
+' Favicon), AlmeVo.Globals (gBrandName), SharedObjects.Functions (ENCRYPT64 ...), ThemeTools.Functions
+' (PaintGradient) and AlmeVo.BuildParam.BuildParam. Each member here hands the call on to it.
+
+Partial Public Module Globals
+
+    Public Property gUsr As SharedObjects.Usr
+        Get
+            Return SharedObjects.Globals.gUsr
+        End Get
+        Set(value As SharedObjects.Usr)
+            SharedObjects.Globals.gUsr = value
+        End Set
+    End Property
+
+    Public ReadOnly Property Favicon As System.Drawing.Icon
+        Get
+            Return SharedObjects.Globals.Favicon
+        End Get
+    End Property
+
+    Public Property gBrandName As String
+        Get
+            Return AlmeVo.Globals.gBrandName
+        End Get
+        Set(value As String)
+            AlmeVo.Globals.gBrandName = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The client's AR accounting basis, read through the shared connection (GetClientARBasis);
+    ''' -1 when the lookup gives nothing.
+    ''' </summary>
+    Public Function GetClientARBasis(ByVal ClientID As Integer) As AlmeVo.Enums.AccountingBasis
+        Dim eMsg As String = ""
+        Dim ab As AlmeVo.Enums.AccountingBasis = -1
+        DT.SelectScalarInteger("EXEC GetClientARBasis " & xNullFunctions.iNull(ClientID, 1, True), ab, eMsg)
+        Return ab
+    End Function
+
+End Module
+
+Partial Module Functions
+
+    Public Function ENCRYPT64(ByVal str As String) As String
+        Return SharedObjects.Functions.ENCRYPT64(str)
+    End Function
+
+    Public Function ENCRYPT64(ByVal str As String, ByVal k As String) As String
+        Return SharedObjects.Functions.ENCRYPT64(str, k)
+    End Function
+
+    Public Function DECRYPT64(ByVal str As String) As String
+        Return SharedObjects.Functions.DECRYPT64(str)
+    End Function
+
+    Public Function PadValue(ByVal input As String, ByVal Len As Integer) As String
+        Return SharedObjects.Functions.PadValue(input, Len)
+    End Function
+
+    Public Function PadValueLeft(ByVal input As String, ByVal Len As Integer) As String
+        Return SharedObjects.Functions.PadValueLeft(input, Len)
+    End Function
+
+    Public Function PadValueLeftSpace(ByVal input As String, ByVal Len As Integer) As String
+        Return SharedObjects.Functions.PadValueLeftSpace(input, Len)
+    End Function
+
+    Public Sub PaintGradient(ByVal rect As Rectangle, ByRef e As PaintEventArgs)
+        ThemeTools.Functions.PaintGradient(rect, e)
+    End Sub
+
+End Module
+
+Friend Module BuildParamCall
+
+    Public Function BuildParam(ByVal type As OleDbType, ByVal value As Object, ByVal name As String, Optional ByVal direction As ParameterDirection = ParameterDirection.Input, Optional ByVal size As Integer = 0) As OleDbParameter
+        Return AlmeVo.BuildParam.BuildParam(type, value, name, direction, size)
+    End Function
+
+End Module
