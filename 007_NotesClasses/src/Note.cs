@@ -127,33 +127,33 @@ namespace NotesClasses
         /// </summary>
         public Note(DataRow dr)
         {
-            this.NoteID = xNullFunctions.iNull(dr["NoteID"]);
+            this.NoteID = (int)xNullFunctions.iNull(dr["NoteID"]);
             // The stored integer is cast straight to the enum, so a value with no matching member
             // is kept as is rather than rejected.
             this.RefType = (AlmeVo.Enums.ObjectTypes)xNullFunctions.iNull(dr["RefType"]);
-            this.RefID = xNullFunctions.iNull(dr["RefID"]);
-            this.CategoryID = xNullFunctions.iNull(dr["CategoryID"]);
+            this.RefID = (int)xNullFunctions.iNull(dr["RefID"]);
+            this.CategoryID = (int)xNullFunctions.iNull(dr["CategoryID"]);
             this.Type = (AlmeVo.Enums.NoteTypes)xNullFunctions.iNull(dr["Type"]);
             // The text column is named "Note", not "NoteText".
             this.NoteText = xNullFunctions.sNull(dr["Note"]);
-            this.InternalViewOnly = xNullFunctions.bNull(dr["InternalViewOnly"]);
-            this.BoardMembersOK = xNullFunctions.bNull(dr["BoardMembersOk"]);
-            this.AlertID = xNullFunctions.iNull(dr["AlertID"]);
-            this.TaskID = xNullFunctions.iNull(dr["TaskID"]);
-            this.AuthorID = xNullFunctions.iNull(dr["AuthorID"]);
-            this.xID = xNullFunctions.iNull(dr["xID"]);
-            this.IsDeleted = xNullFunctions.bNull(dr["IsDeleted"]);
-            this.CreatedBy = xNullFunctions.iNull(dr["CreatedBy"]);
+            this.InternalViewOnly = (bool)xNullFunctions.bNull(dr["InternalViewOnly"]);
+            this.BoardMembersOK = (bool)xNullFunctions.bNull(dr["BoardMembersOk"]);
+            this.AlertID = (int)xNullFunctions.iNull(dr["AlertID"]);
+            this.TaskID = (int)xNullFunctions.iNull(dr["TaskID"]);
+            this.AuthorID = (int)xNullFunctions.iNull(dr["AuthorID"]);
+            this.xID = (int)xNullFunctions.iNull(dr["xID"]);
+            this.IsDeleted = (bool)xNullFunctions.bNull(dr["IsDeleted"]);
+            this.CreatedBy = (int)xNullFunctions.iNull(dr["CreatedBy"]);
             this.CreatedByName = xNullFunctions.sNull(dr["CreatedByName"]);
-            this.ModifiedBy = xNullFunctions.iNull(dr["ModifiedBy"]);
+            this.ModifiedBy = (int)xNullFunctions.iNull(dr["ModifiedBy"]);
             this.ModifiedByName = xNullFunctions.sNull(dr["ModifiedByName"]);
-            this.Recurring = xNullFunctions.bNull(dr["Recurring"]);
+            this.Recurring = (bool)xNullFunctions.bNull(dr["Recurring"]);
             this.Category = xNullFunctions.sNull(dr["Category"]);
             this.Author = xNullFunctions.sNull(dr["Author"]);
             // The three dates are set through their fields, so the property setters are bypassed.
-            this.mNoteDate = xNullFunctions.dNull(dr["NoteDate"]);
-            this.mLastModified = xNullFunctions.dNull(dr["LastModified"]);
-            this.mDateCreated = xNullFunctions.dNull(dr["DateCreated"]);
+            this.mNoteDate = (DateTime)xNullFunctions.dNull(dr["NoteDate"]);
+            this.mLastModified = (DateTime)xNullFunctions.dNull(dr["LastModified"]);
+            this.mDateCreated = (DateTime)xNullFunctions.dNull(dr["DateCreated"]);
         }
 
         /// <summary>

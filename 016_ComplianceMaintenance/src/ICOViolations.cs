@@ -1,7 +1,7 @@
 using System;
 using xNull;
 using AlmeVo;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 
 using System.Data;
 using System.Collections;
@@ -93,10 +93,10 @@ namespace ComplianceMaintenance
             mKBItemID = dr["KBItemID"].iNull(0, true);
             mKBItem = dr["ItemName"].sNull(0, true);
             mInspectorID = dr["InspectorID"].iNull(0, true);
-            mViolationDate = dr["ViolationDate"].dNull(0, true);
+            mViolationDate = (DateTime)dr["ViolationDate"].dNull(0, true);
             mDescription = dr["Description"].sNull(0, true);
             mSource = dr["Source"].iNull(0, true);
-            mAppealDate = dr["AppealDate"].dNull(0, true);
+            mAppealDate = (DateTime)dr["AppealDate"].dNull(0, true);
             // The integer column is cast straight to the enum, so a value with no matching member
             // is kept as an unnamed ViolationStatuses value.
             mStatus = (ViolationStatuses)dr["Status"].iNull(0, true);
@@ -104,7 +104,7 @@ namespace ComplianceMaintenance
             mRequiredAction = dr["requiredAction"].sNull(0, true);
             mOverrideRequiredAction = dr["OverrideRequiredAction"].sNull(0, true);
             mCreatedBy = dr["CreatedBy"].iNull(0, true);
-            mClosedDate = dr["ClosedDate"].dNull(0, true);
+            mClosedDate = (DateTime)dr["ClosedDate"].dNull(0, true);
 
             // CurrentStageID may be missing from some queries; a missing column leaves the field
             // at zero instead of failing the whole row.
@@ -129,9 +129,9 @@ namespace ComplianceMaintenance
             {
             }
             
-            mNextActionDate = dr["NextActionDate"].dNull(0, true);
+            mNextActionDate = (DateTime)dr["NextActionDate"].dNull(0, true);
 
-            mDueDate = dr["DueDate"].dNull(0, true);
+            mDueDate = (DateTime)dr["DueDate"].dNull(0, true);
             mActionCount = dr["ActionCount"].iNull(0, true);
             mActualStatus = dr["ActualStatus"].iNull(0, true);
             mStatusText = dr["StatusText"].sNull(0, true);
@@ -360,15 +360,15 @@ namespace ComplianceMaintenance
             // An unknown stored number casts to an unnamed ViolationActions value instead of
             // failing.
             mActionType = (ViolationActions)(dr["ActionType"].iNull(0, true));
-            mActionDate = dr["ActionDate"].dNull(0, true);
+            mActionDate = (DateTime)dr["ActionDate"].dNull(0, true);
             mAuthor = dr["Author"].sNull(0, true);
             mStageID = dr["StageID"].iNull(0, true);
             mTemplateID = dr["TemplateID"].iNull(0, true);
             mTemplateName = dr["TemplateName"].sNull(0, true);
             mRefType = (ViolationActionReferenceTypes)dr["RefType"].iNull(0, true);
             mRefID = dr["RefID"].iNull(0, true);
-            mRefDate = dr["RefDate"].dNull(0, true);
-            mManualNextActionDate = dr["ManualNextActionDate"].dNull(0, true);
+            mRefDate = (DateTime)dr["RefDate"].dNull(0, true);
+            mManualNextActionDate = (DateTime)dr["ManualNextActionDate"].dNull(0, true);
             mPrinted = dr["Printed"].bNull(0, true);
             mSource = (Violation.ViolationSources)dr["Source"].iNull(0, true);
             if (dr.Table.Columns.Contains("PDocID"))

@@ -3,7 +3,7 @@ using System.Data;
 using System.Data.SqlClient;
 using System.Collections.Generic;
 using xNull;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 
 namespace ComplianceMaintenance
 {
@@ -19,7 +19,7 @@ namespace ComplianceMaintenance
         private string mWorkOrderNumber = "";
         private DateTime mProblemDate;
         private int mGroupID;
-        private ObjectTypes mRefType = ObjectTypes.unit;
+        private ObjectTypes mRefType = ObjectTypes.Unit;
         private int mRefID;
         private int mActualStatus;
         private string mStatusText = "";
@@ -57,7 +57,7 @@ namespace ComplianceMaintenance
             ProblemID = dr["ProblemID"].iNull();
             GroupID = dr["GroupID"].iNull();
             WorkOrderNumber = dr["WorkOrderNumber"].sNull();
-            ProblemDate = dr["ProblemDate"].dNull();
+            ProblemDate = (DateTime)dr["ProblemDate"].dNull();
             ActualStatus = dr["ActualStatus"].iNull();
             StatusText = dr["StatusText"].sNull();
             KBCatID = dr["KBCatID"].iNull();
@@ -67,7 +67,7 @@ namespace ComplianceMaintenance
             // Status, RefType and Source are cast straight from integers, so a stored number
             // outside the enum still loads as an unnamed enum value.
             Status = (MaintenanceStatuses)dr["Status"].iNull();
-            DeadlineDate = dr["DeadlineDate"].dNull();
+            DeadlineDate = (DateTime)dr["DeadlineDate"].dNull();
             // From here on fields are set directly instead of through their properties; both store
             // the same value.
             mDescription = dr["Description"].sNull();

@@ -62,9 +62,9 @@ namespace ComplianceMaintenance
             mActionType = (MaintenanceActions)dr["ActionType"].iNull();
             mTemplateID = dr["TemplateID"].iNull();
             mTemplateName = dr["TemplateName"].sNull();
-            mActionDate = dr["ActionDate"].dNull();
+            mActionDate = (DateTime)dr["ActionDate"].dNull();
             mAuthor = dr["Author"].sNull();
-            mDeadlineDate = dr["DeadlineDate"].dNull();
+            mDeadlineDate = (DateTime)dr["DeadlineDate"].dNull();
             mPDocID = dr["PDocID"].iNull();
             mPrinted = dr["Printed"].bNull();
         }

@@ -28,7 +28,7 @@ namespace ComplianceMaintenance
             mFineID = dr["FineID"].iNull();
             mViolationID = dr["ViolationID"].iNull();
             mAmount = dr["Amount"].decNull();
-            mFineDate = dr["FineDate"].dNull();
+            mFineDate = (DateTime)dr["FineDate"].dNull();
             mAuthor = dr["Author"].sNull();
             mARTransID = dr["ARTransID"].iNull();
         }

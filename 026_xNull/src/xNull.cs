@@ -3,7 +3,7 @@ using System;
 namespace xNull {
     public static class xNull {
         [System.Diagnostics.DebuggerStepThrough]
-        public static Decimal decNull(Object value,
+        public static Decimal decNull(this Object value,
                                       int dir = 0,
                                       bool AllowNull = true) {
             // Both branches behave the same here; any conversion failure, including DBNull or
@@ -36,7 +36,7 @@ namespace xNull {
         }
 
         [System.Diagnostics.DebuggerStepThrough]
-        public static Double dblNull(Object value,
+        public static Double dblNull(this Object value,
                                      int dir = 0,
                                      bool AllowNull = true) {
             if (dir == 0) {
@@ -67,7 +67,7 @@ namespace xNull {
         }
 
         [System.Diagnostics.DebuggerStepThrough]
-        public static Int32 iNull(Object value,
+        public static Int32 iNull(this Object value,
                                   int dir = 0,
                                   bool AllowNull = true) {
             if (dir == 0) {
@@ -104,7 +104,7 @@ namespace xNull {
         /// formatted for a query.
         /// </summary>
         [System.Diagnostics.DebuggerStepThrough]
-        public static String sNull(Object value,
+        public static String sNull(this Object value,
                                    int dir = 0,
                                    bool AllowNull = true) {
             if (dir == 0) {
@@ -143,7 +143,7 @@ namespace xNull {
         /// return type.
         /// </summary>
         [System.Diagnostics.DebuggerStepThrough]
-        public static Object dNull(Object value,
+        public static Object dNull(this Object value,
                                    int dir = 0,
                                    bool AllowNull = true) {
             // DateTime.MinValue is returned as the default for null or unconvertible input, so
@@ -186,7 +186,7 @@ namespace xNull {
         }
 
         [System.Diagnostics.DebuggerStepThrough]
-        public static bool bNull(Object value,
+        public static bool bNull(this Object value,
                                  int dir = 0,
                                  bool AllowNull = true,
                                  Exception ex = null) {

@@ -243,7 +243,7 @@ namespace CommonClasses
 
         /// <summary>
         /// Extension must not be null. Matching ignores case and dots, so ".PDF" and "pdf" both
-        /// give Pdf. Unlisted extensions map to Other.
+        /// give PDF. Unlisted extensions map to Other.
         /// </summary>
         public Enums.DocumentTypes GetDocType()
         {

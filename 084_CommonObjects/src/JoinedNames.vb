@@ -79,8 +79,24 @@ End Module
 
 Friend Module BuildParamCall
 
+    ' The files call both BuildParam(type, value, name) and BuildParam.BuildParam(type, value, name).
+    ' This module stands nearer than the imports, so the bare name reaches it in either form: the
+    ' first with arguments, the second through BuildParam() and the builder it hands back.
     Public Function BuildParam(ByVal type As OleDbType, ByVal value As Object, ByVal name As String, Optional ByVal direction As ParameterDirection = ParameterDirection.Input, Optional ByVal size As Integer = 0) As OleDbParameter
         Return AlmeVo.BuildParam.BuildParam(type, value, name, direction, size)
     End Function
+
+    Public Function BuildParam() As ParamBuilder
+        Return New ParamBuilder
+    End Function
+
+    Friend NotInheritable Class ParamBuilder
+        Public Function BuildParam(ByVal type As OleDbType, ByVal value As Object, ByVal name As String, Optional ByVal direction As ParameterDirection = ParameterDirection.Input, Optional ByVal size As Integer = 0) As OleDbParameter
+            Return AlmeVo.BuildParam.BuildParam(type, value, name, direction, size)
+        End Function
+        Public Function BuildSQLParam(ByVal type As SqlDbType, ByVal value As Object, ByVal name As String, Optional ByVal direction As ParameterDirection = ParameterDirection.Input, Optional ByVal size As Integer = 0) As SqlClient.SqlParameter
+            Return AlmeVo.BuildParam.BuildSQLParam(type, value, name, direction, size)
+        End Function
+    End Class
 
 End Module

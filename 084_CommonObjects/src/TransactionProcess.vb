@@ -250,11 +250,11 @@ Public Class TransactionProcess
                     'in the case of ACH the entire batch is selected in Setup as one PostingCode
 
                     If (mPostingCode Is Nothing) Then
-                        mPostingCode = art(localDT)
+                        mPostingCode = art.PostingCode(localDT)
                     End If
 
                     If RentsRecievedPaymentBatch Then
-                        art(localDT).DebitGLAcctID = art(localDT).CreditGLAcctID
+                        art.PostingCode(localDT).DebitGLAcctID = art.PostingCode(localDT).CreditGLAcctID
                     End If
 
                     If (art.Post(erMsg, localDT)) Then  'ARTransactions.vb
@@ -265,7 +265,7 @@ Public Class TransactionProcess
                         ' the single GL pair can only face one direction. The check runs after
                         ' Post, so the offending transaction is already written and the rollback
                         ' removes it.
-                        If Not bLoadedPos And art(localDT).Type = PostingCodeTypes.AR And art.Amount > 0 Then
+                        If Not bLoadedPos And art.PostingCode(localDT).Type = PostingCodeTypes.AR And art.Amount > 0 Then
                             bLoadedPos = True
                             If bLoadedNeg Then
                                 S = "EXEC RollbackARTransactions " & xNullFunctions.iNull(mTokenID, 1, True)
@@ -273,7 +273,7 @@ Public Class TransactionProcess
                                 Return False
                             End If
                         End If
-                        If Not bLoadedNeg And art(localDT).Type = PostingCodeTypes.AR And art.Amount < 0 Then
+                        If Not bLoadedNeg And art.PostingCode(localDT).Type = PostingCodeTypes.AR And art.Amount < 0 Then
                             bLoadedNeg = True
                             If bLoadedPos Then
                                 S = "EXEC RollbackARTransactions " & xNullFunctions.iNull(mTokenID, 1, True)
@@ -439,11 +439,11 @@ Public Class TransactionProcess
 
                     art.GLTransactionID = mTokenID
                     If (mPostingCode Is Nothing) Then
-                        mPostingCode = art(localDT)
+                        mPostingCode = art.PostingCode(localDT)
                     End If
 
                     If (art.Post(erMsg, artSQLS, localDT)) Then  'ARTransactions.vb
-                        If Not bLoadedPos And art(localDT).Type = PostingCodeTypes.AR And art.Amount > 0 Then bLoadedPos = True
+                        If Not bLoadedPos And art.PostingCode(localDT).Type = PostingCodeTypes.AR And art.Amount > 0 Then bLoadedPos = True
                         nTransTotal += art.Amount
                         mPostedTransactions.Add(art)
                     Else

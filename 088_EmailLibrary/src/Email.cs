@@ -203,7 +203,7 @@ namespace EmailLibrary
 
                 using (SmtpClient sc = new SmtpClient())
                 {
-                    sc.UseDefaultCredentials = true;
+                    // A pickup folder takes no credentials (and Mono refuses UseDefaultCredentials).
                     sc.DeliveryMethod = SmtpDeliveryMethod.SpecifiedPickupDirectory;
                     // International format lets addresses and headers with non-ASCII characters be
                     // written rather than rejected.

@@ -6,7 +6,7 @@ namespace AlertEngine
     using Abstracts.Alerts;
     using System.Collections.Generic;
     using System.Linq;
-    using AlmeVo.Enums;
+    using static AlmeVo.Enums;
     using AlmeVo;
 
 

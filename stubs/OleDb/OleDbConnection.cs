@@ -149,6 +149,14 @@ namespace System.Data.OleDb
         protected override void Dispose(bool disposing)
         {
             if (disposing) Close();
+            else if (_backend != null)
+            {
+                // Collected while open (a caller that returned without Close): the database
+                // connection goes back to the pool from a worker thread, not from the finalizer.
+                var b = _backend;
+                _backend = null;
+                System.Threading.ThreadPool.QueueUserWorkItem(_ => { try { b.Dispose(); } catch { } });
+            }
             base.Dispose(disposing);
         }
     }

@@ -1,0 +1,79 @@
+using System;
+using System.IO;
+using CaliberData;
+using Xunit;
+using static AlmeVo.Enums;
+
+namespace CommonClasses.Tests
+{
+    public class EmailAddressTests
+    {
+        public EmailAddressTests()
+        {
+            if (!LoggingService.LogService.IsInitialized) LoggingService.LogService.InitSerilog("tests", k => null);
+        }
+
+        // No database answers here: Save fails, but only after it has tidied the address list.
+        [Theory]
+        [InlineData("ann@owners.test\r\nbob@owners.test\rcy@owners.test\n", "ann@owners.test;bob@owners.test;cy@owners.test")]
+        [InlineData(";ann@owners.test;;bob@owners.test;", "ann@owners.test;bob@owners.test")]
+        [InlineData("ann@owners.test;;;;bob@owners.test", "ann@owners.test;;bob@owners.test")]
+        public void Save_JoinsTheListWithSingleSemicolons_BeforeItIsStored(string typed, string stored)
+        {
+            var cp = new ConnectionParameters("Provider=SQLOLEDB;Server=nodb.invalid;Database=x", "", ConnectionTypes.DirectOnly, new SharedObjects.Usr { RefID = 3 });
+            var e = new EmailAddress { Email = typed };
+            string eMsg = "";
+
+            Assert.False(e.Save(cp, ref eMsg));
+            Assert.NotEqual("", eMsg);
+            Assert.Equal(stored, e.Email);
+        }
+    }
+
+    public class AddressTests
+    {
+        [Theory]
+        [InlineData("12 Oak St", "4B", "Suite 2", "Springfield", "IL", "62701", "USA", "12 Oak St, 4B\r\nSuite 2\r\nSpringfield, IL  62701")]
+        [InlineData("", "", "", "Toronto", "", "M5V", "Canada", "Toronto  M5V\r\nCanada")]
+        [InlineData("", "", "", "", "", "", "Canada", "")]
+        [InlineData("", "7", "", "", "TX", "", "us", "7\r\nTX\r\nus")]
+        public void ToString_BuildsTheAddressBlock(string a1, string unit, string a2, string city, string state, string zip, string country, string block)
+        {
+            Assert.Equal(block, new Address(unit, a1, a2, city, state, zip, country).ToString());
+        }
+    }
+
+    public class DocumentTests
+    {
+        [Theory]
+        [InlineData(".PDF", DocumentTypes.PDF)]
+        [InlineData("xlsx", DocumentTypes.Excel)]
+        [InlineData(".jpg", DocumentTypes.Picture)]
+        [InlineData(".eml", DocumentTypes.Email)]
+        [InlineData(".zip", DocumentTypes.Other)]
+        public void GetDocType_GoesByTheExtension(string ext, DocumentTypes type)
+        {
+            Assert.Equal(type, new Document { Extension = ext }.GetDocType());
+        }
+    }
+
+    public class AttachmentHelperTests
+    {
+        [Fact]
+        public void Content_IsReadFromTheFileOnce_AndKeptAfterTheFileChanges()
+        {
+            string path = Path.GetTempFileName();
+            try
+            {
+                File.WriteAllBytes(path, new byte[] { 1, 2, 3 });
+                var a = new AttachmentHelper(path, "notice.pdf");
+
+                Assert.Equal("AQID", a.GetFileContentBase64());
+                File.WriteAllBytes(path, new byte[] { 9 });
+                Assert.Equal(new byte[] { 1, 2, 3 }, a.GetFileContent());
+                Assert.Equal("AQID", a.GetFileContentBase64());
+            }
+            finally { File.Delete(path); }
+        }
+    }
+}
