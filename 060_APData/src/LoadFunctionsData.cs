@@ -56,14 +56,14 @@ namespace APData
 
                 // The out parameters overwrite ds and erMsg on every call, so whatever the caller
                 // passed in is replaced even on failure.
-                if (!_DT.ExecuteSPFill("[LoadAPProcess]", ref paramArray, "Processes", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[LoadAPProcess]", ref paramArray, "Processes", ref ds, ref erMsg)) {
                     return false;
                 }
             }
             catch (Exception ex) {
                 var olog = new ErrorReporting.Functions();
 
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "APLD-01" + " : " + "LoadAllMasterProcesses", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "APLD-01" + " : " + "LoadAllMasterProcesses", _AppConn.UserID);
                 erMsg = "Error loading master processes from the database.";
                 return false;
             }
@@ -87,7 +87,7 @@ namespace APData
 
             try
             {
-                if (!_DT.ExecuteSPFill("[LoadAPWorkflowByInvoiceAndClient]", ref paramArray, "Processes", out oDataSet, out sErrMessage))
+                if (!_DT.ExecuteSPFill("[LoadAPWorkflowByInvoiceAndClient]", ref paramArray, "Processes", ref oDataSet, ref sErrMessage))
                 {
                     return false;
                 }
@@ -117,7 +117,7 @@ namespace APData
 
             try
             {
-                if (!_DT.ExecuteSPFill("[LoadAPProcess]", ref paramArray, "Processes", out oDataSet, out sErrMessage))
+                if (!_DT.ExecuteSPFill("[LoadAPProcess]", ref paramArray, "Processes", ref oDataSet, ref sErrMessage))
                 {
                     return false;
                 }
@@ -128,7 +128,7 @@ namespace APData
 
                 // This logs under the same APLD-02 tag and method name as LoadAPClientProcess. Log
                 // entries from the two cannot be told apart.
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-02" + " : " + "LoadAPClientProcess", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-02" + " : " + "LoadAPClientProcess", _AppConn.UserID);
                 sErrMessage = "Error loading AP Processes from the database.";
                 return false;
             }
@@ -139,14 +139,14 @@ namespace APData
             try {
                 var paramArray = GetParams_LoadAPClientProcess(iClientID);
 
-                if (!_DT.ExecuteSPFill("[LoadAPProcess]", ref paramArray, "Processes", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[LoadAPProcess]", ref paramArray, "Processes", ref ds, ref erMsg)) {
                     return false;
                 }
             }
             catch (Exception ex) {
                 var olog = new ErrorReporting.Functions();
 
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-02" + " : " + "LoadAPClientProcess", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-02" + " : " + "LoadAPClientProcess", _AppConn.UserID);
                 erMsg = "Error loading AP Processes from the database.";
                 return false;
             }
@@ -170,14 +170,14 @@ namespace APData
             try {
                 var paramArray = GetParams_LoadSingleProcessFromID(iProcessID);
 
-                if (!_DT.ExecuteSPFill("[LoadAPProcess]", ref paramArray, "Processes", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[LoadAPProcess]", ref paramArray, "Processes", ref ds, ref erMsg)) {
                     return false;
                 }
             }
             catch (Exception ex) {
                 var olog = new ErrorReporting.Functions();
 
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-03" + " : " + "LoadSingleProcessFromID", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-03" + " : " + "LoadSingleProcessFromID", _AppConn.UserID);
                 erMsg = "Error loading AP Processes from the database.";
                 return false;
             }
@@ -199,14 +199,14 @@ namespace APData
             try {
                 var paramArray = GetParams_LoadClientIDsFromProcessID(iProcessID);
 
-                if (!_DT.ExecuteSPFill("[GetClientsbyProcessID]", ref paramArray, "ClientIDs", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[GetClientsbyProcessID]", ref paramArray, "ClientIDs", ref ds, ref erMsg)) {
                     return false;
                 }
             }
             catch (Exception ex) {
                 var olog = new ErrorReporting.Functions();
 
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-04" + " : " + "LoadClientIDsFromProcessID", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-04" + " : " + "LoadClientIDsFromProcessID", _AppConn.UserID);
                 erMsg = "Error loading Client IDs from the database.";
                 return false;
             }
@@ -229,14 +229,14 @@ namespace APData
             try {
                 var paramArray = GetParams_LoadOldWorkflowDefinition(iClientID);
 
-                if (!_DT.ExecuteSPFill("[AP_LoadPaymentWorkflowDefinition]", ref paramArray, "WFDef", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[AP_LoadPaymentWorkflowDefinition]", ref paramArray, "WFDef", ref ds, ref erMsg)) {
                     return false;
                 }
             }
             catch (Exception ex) {
                 var olog = new ErrorReporting.Functions();
 
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-1000" + " : " + "LoadOldWorkflowDefinition", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-1000" + " : " + "LoadOldWorkflowDefinition", _AppConn.UserID);
                 erMsg = "Error loading Client Workflow Definition from the database.";
                 return false;
             }
@@ -250,7 +250,7 @@ namespace APData
         public bool LoadOldWorkflowDefinitions(int iClientID, ref DataSet ds, ref string erMsg)
         {
             try {
-                if (!_DT.ExecuteSPFill("[AP_LoadPaymentWorkflowDefinitions]", "WFDefs", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[AP_LoadPaymentWorkflowDefinitions]", "WFDefs", ref ds, ref erMsg)) {
                     return false;
                 }
             }
@@ -258,7 +258,7 @@ namespace APData
                 var olog = new ErrorReporting.Functions();
 
                 // Logs with the same tag as the single-client version.
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-1000" + " : " + "LoadOldWorkflowDefinition", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-1000" + " : " + "LoadOldWorkflowDefinition", _AppConn.UserID);
                 erMsg = "Error loading Client Workflow Definition from the database.";
                 return false;
             }
@@ -278,14 +278,14 @@ namespace APData
             try {
                 var paramArray = GetParams_LoadOldBoardAdvancedOptions(iClientID);
 
-                if (!_DT.ExecuteSPFill("[AP_LoadBoardAdvancedOptions]", ref paramArray, "BdAdvanced", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[AP_LoadBoardAdvancedOptions]", ref paramArray, "BdAdvanced", ref ds, ref erMsg)) {
                     return false;
                 }
             }
             catch (Exception ex) {
                 var olog = new ErrorReporting.Functions();
 
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-1001" + " : " + "LoadOldBoardAdvancedOptions", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-1001" + " : " + "LoadOldBoardAdvancedOptions", _AppConn.UserID);
                 erMsg = "Error loading Client Board Advanced Options from the database.";
                 return false;
             }
@@ -300,14 +300,14 @@ namespace APData
         public bool LoadAllOldBoardAdvancedOptions(int iClientID, ref DataSet ds, ref string erMsg)
         {
             try {
-                if (!_DT.ExecuteSPFill("[AP_LoadAllBoardAdvancedOptions]", "BdAdvanced", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[AP_LoadAllBoardAdvancedOptions]", "BdAdvanced", ref ds, ref erMsg)) {
                     return false;
                 }
             }
             catch (Exception ex) {
                 var olog = new ErrorReporting.Functions();
 
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-1001" + " : " + "LoadOldBoardAdvancedOptions", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-1001" + " : " + "LoadOldBoardAdvancedOptions", _AppConn.UserID);
                 erMsg = "Error loading Client Board Advanced Options from the database.";
                 return false;
             }
@@ -328,14 +328,14 @@ namespace APData
             try {
                 var paramArray = GetParams_LoadProcessStageFromStageID(iStageID);
 
-                if (!_DT.ExecuteSPFill("[LoadProcessStageFromID]", ref paramArray, "Stage", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[LoadProcessStageFromID]", ref paramArray, "Stage", ref ds, ref erMsg)) {
                     return false;
                 }
             }
             catch (Exception ex) {
                 var olog = new ErrorReporting.Functions();
 
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-05" + " : " + "LoadProcessStageFromStageID", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-05" + " : " + "LoadProcessStageFromStageID", _AppConn.UserID);
                 erMsg = "Error loading AP Process Stage from the database.";
                 return false;
             }
@@ -356,14 +356,14 @@ namespace APData
             try {
                 var paramArray = GetParams_LoadProcessStagesFromProcessID(iProcessID);
 
-                if (!_DT.ExecuteSPFill("[LoadProcessStagesFromProcessID]", ref paramArray, "Stages", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[LoadProcessStagesFromProcessID]", ref paramArray, "Stages", ref ds, ref erMsg)) {
                     return false;
                 }
             }
             catch (Exception ex) {
                 var olog = new ErrorReporting.Functions();
 
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-06" + " : " + "LoadProcessStagesFromProcessID", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-06" + " : " + "LoadProcessStagesFromProcessID", _AppConn.UserID);
                 erMsg = "Error AP Process Stages from the database.";
                 return false;
             }
@@ -388,14 +388,14 @@ namespace APData
             try {
                 var paramArray = GetParams_LoadAdvanceSetupFromStageID(iStageID, iClientID);
 
-                if (!_DT.ExecuteSPFill("[LoadAdvancedSetupfromStageID]", ref paramArray, "Setup", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[LoadAdvancedSetupfromStageID]", ref paramArray, "Setup", ref ds, ref erMsg)) {
                     return false;
                 }
             }
             catch (Exception ex) {
                 var olog = new ErrorReporting.Functions();
 
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-07" + " : " + "LoadAdvanceSetupFromStageID", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-07" + " : " + "LoadAdvanceSetupFromStageID", _AppConn.UserID);
                 erMsg = "Error loading AP Stage Advanced Setup from the database.";
                 return false;
             }
@@ -416,14 +416,14 @@ namespace APData
             try {
                 var paramArray = GetParams_LoadClientAccounts(iClientID);
 
-                if (!_DT.ExecuteSPFill("[APLoadClientAccounts]", ref paramArray, "accounts", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[APLoadClientAccounts]", ref paramArray, "accounts", ref ds, ref erMsg)) {
                     return false;
                 }
             }
             catch (Exception ex) {
                 var olog = new ErrorReporting.Functions();
 
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-08" + " : " + "LoadClientAccounts", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-08" + " : " + "LoadClientAccounts", _AppConn.UserID);
                 erMsg = "Error loading Client Accounts from the database.";
                 return false;
             }
@@ -433,14 +433,14 @@ namespace APData
         public bool LoadClientAccounts(ref DataSet ds, ref string erMsg)
         {
             try {
-                if (!_DT.ExecuteSPFill("[APLoadClientAccounts]", "accounts", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[APLoadClientAccounts]", "accounts", ref ds, ref erMsg)) {
                     return false;
                 }
             }
             catch (Exception ex) {
                 var olog = new ErrorReporting.Functions();
 
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-08" + " : " + "LoadClientAccounts", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-08" + " : " + "LoadClientAccounts", _AppConn.UserID);
                 erMsg = "Error loading Client Accounts from the database.";
                 return false;
             }
@@ -460,14 +460,14 @@ namespace APData
             try {
                 var paramArray = GetParams_LoadAdditionalOptionsFromProcessID(iProcessID);
 
-                if (!_DT.ExecuteSPFill("[LoadAPAdditionalOptions]", ref paramArray, "options", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[LoadAPAdditionalOptions]", ref paramArray, "options", ref ds, ref erMsg)) {
                     return false;
                 }
             }
             catch (Exception ex) {
                 var olog = new ErrorReporting.Functions();
 
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-09" + " : " + "LoadAdditionalOptionsFromProcessID", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-09" + " : " + "LoadAdditionalOptionsFromProcessID", _AppConn.UserID);
                 erMsg = "Error loading Additional Options from the database.";
                 return false;
             }
@@ -488,7 +488,7 @@ namespace APData
             try {
                 var paramArray = GetParams_LoadSingleInvoiceWithID(iInvoiceID);
 
-                if (!_DT.ExecuteSPFill("[LoadInvoiceByInvoiceID]", ref paramArray, "Invoice", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[LoadInvoiceByInvoiceID]", ref paramArray, "Invoice", ref ds, ref erMsg)) {
                     return false;
                 }
             }
@@ -496,7 +496,7 @@ namespace APData
                 var olog = new ErrorReporting.Functions();
 
                 // The tag APLD-9.5 is a literal string and must be searched for as such.
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-9.5" + " : " + "LoadSingleInvoiceWithID", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-9.5" + " : " + "LoadSingleInvoiceWithID", _AppConn.UserID);
                 erMsg = "Error loading invoice from the database.";
                 return false;
             }
@@ -511,14 +511,14 @@ namespace APData
         public bool LoadPaymentGLAccounts(ref DataSet ds, ref string erMsg)
         {
             try {
-                if (!_DT.ExecuteSPFill("[APLoadInvoicePaymentGLAccounts]", "Accounts", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[APLoadInvoicePaymentGLAccounts]", "Accounts", ref ds, ref erMsg)) {
                     return false;
                 }
             }
             catch (Exception ex) {
                 var olog = new ErrorReporting.Functions();
 
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-10" + " : " + "LoadPaymentGLAccounts", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-10" + " : " + "LoadPaymentGLAccounts", _AppConn.UserID);
                 erMsg = "Error loading Payment GL Accounts from the database.";
                 return false;
             }
@@ -529,14 +529,14 @@ namespace APData
             try {
                 var paramArray = GetParams_LoadGLAccounts();
 
-                if (!_DT.ExecuteSPFill("[LoadLineItemGLAccountsforInvoice]", ref paramArray, "Accounts", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[LoadLineItemGLAccountsforInvoice]", ref paramArray, "Accounts", ref ds, ref erMsg)) {
                     return false;
                 }
             }
             catch (Exception ex) {
                 var olog = new ErrorReporting.Functions();
 
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-10" + " : " + "LoadLineItemsGLAccounts", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-10" + " : " + "LoadLineItemsGLAccounts", _AppConn.UserID);
                 erMsg = "Error loading Line Item GL Accounts from the database.";
                 return false;
             }
@@ -555,13 +555,13 @@ namespace APData
         {
             try {
                 var paramArray = GetParams_LoadCostCenters();
-                if (!_DT.ExecuteSPFill("[LoadCostCentersforInvoice]", ref paramArray, "CostCenters", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[LoadCostCentersforInvoice]", ref paramArray, "CostCenters", ref ds, ref erMsg)) {
                     return false;
                 }
             }
             catch (Exception ex) {
                 var olog = new ErrorReporting.Functions();
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-11" + " : " + "LoadCostCenters", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-11" + " : " + "LoadCostCenters", _AppConn.UserID);
                 erMsg = "Error loading Cost Centers from the database.";
                 return false;
             }
@@ -575,13 +575,13 @@ namespace APData
         public bool LoadPaymentTerms(ref DataSet ds, ref string erMsg)
         {
             try {
-                if (!_DT.ExecuteSPFill("[LoadPaymentTermsforInvoice]", "PaymentTerms", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[LoadPaymentTermsforInvoice]", "PaymentTerms", ref ds, ref erMsg)) {
                     return false;
                 }
             }
             catch (Exception ex) {
                 var olog = new ErrorReporting.Functions();
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-13" + " : " + "LoadPaymentTerms", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-13" + " : " + "LoadPaymentTerms", _AppConn.UserID);
                 erMsg = "Error loading Payment Terms from the database.";
                 return false;
             }
@@ -613,14 +613,14 @@ namespace APData
         {
             try {
                 var paramArray = GetParams_LoadAPIInvoiceClients();
-                if (!_DT.ExecuteSPFill("[LoadClientsforInvoice]", ref paramArray, "Clients", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[LoadClientsforInvoice]", ref paramArray, "Clients", ref ds, ref erMsg)) {
                     return false;
                 }
 
             }
             catch (Exception ex) {
                 var olog = new ErrorReporting.Functions();
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-14" + " : " + "LoadAPInvoiceClients", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-14" + " : " + "LoadAPInvoiceClients", _AppConn.UserID);
                 erMsg = "Error loading AP Invoice Clients from the database.";
                 return false;
             }
@@ -636,7 +636,7 @@ namespace APData
             try
             {
                 var paramArray = GetParams_LoadAPIInvoiceClient(clientid);
-                if (!_DT.ExecuteSPFill("[LoadClientforInvoice]", ref paramArray, "Clients", out ds, out erMsg))
+                if (!_DT.ExecuteSPFill("[LoadClientforInvoice]", ref paramArray, "Clients", ref ds, ref erMsg))
                 {
                     return false;
                 }
@@ -645,7 +645,7 @@ namespace APData
             catch (Exception ex)
             {
                 var olog = new ErrorReporting.Functions();
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-14" + " : " + "LoadAPInvoiceClients", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-14" + " : " + "LoadAPInvoiceClients", _AppConn.UserID);
                 erMsg = "Error loading AP Invoice Clients from the database.";
                 return false;
             }
@@ -680,14 +680,14 @@ namespace APData
         {
             try {
                 var paramArray = GetParams_LoadAPInvoicePayees(bIncludeVendorAddress);
-                if (!_DT.ExecuteSPFill("[LoadPayeesforInvoice]", ref paramArray, "Payees", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[LoadPayeesforInvoice]", ref paramArray, "Payees", ref ds, ref erMsg)) {
                     return false;
                 }
 
             }
             catch (Exception ex) {
                 var olog = new ErrorReporting.Functions();
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-15" + " : " + "LoadAPInvoicePayees", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-15" + " : " + "LoadAPInvoicePayees", _AppConn.UserID);
                 erMsg = "Error loading AP Invoice Payees from the database.";
                 return false;
             }
@@ -701,14 +701,14 @@ namespace APData
         {
             try {
                 var paramArray = GetParams_LoadAPInvoicePayee(payeeid, payeetype);
-                if (!_DT.ExecuteSPFill("[LoadPayeeforInvoice]", ref paramArray, "Payee", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[LoadPayeeforInvoice]", ref paramArray, "Payee", ref ds, ref erMsg)) {
                     return false;
                 }
 
             }
             catch (Exception ex) {
                 var olog = new ErrorReporting.Functions();
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-15" + " : " + "LoadAPInvoicePayees", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-15" + " : " + "LoadAPInvoicePayees", _AppConn.UserID);
                 erMsg = "Error loading AP Invoice Payees from the database.";
                 return false;
             }
@@ -721,13 +721,13 @@ namespace APData
         public bool LoadMgmtCoAllowedPaymentTypes(ref DataSet ds, ref string erMsg)
         {
             try {
-                if (!_DT.ExecuteSPFill("[LoadAcceptedPaymentTypesforInvoice]", "Bitmask", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[LoadAcceptedPaymentTypesforInvoice]", "Bitmask", ref ds, ref erMsg)) {
                     return false;
                 }
             }
             catch (Exception ex) {
                 var olog = new ErrorReporting.Functions();
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-16" + " : " + "LoadMgmtCoAllowedPaymentTypes", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-16" + " : " + "LoadMgmtCoAllowedPaymentTypes", _AppConn.UserID);
                 erMsg = "Error loading setting for Allowed Payment Types from the database.";
                 return false;
             }
@@ -752,7 +752,7 @@ namespace APData
             try {
                 var paramArray = GetParams_LoadLastPaymentInfoForClient(iClientID);
 
-                if (!_DT.ExecuteSPFill("[AP_GetLastPaymentInfoForClient]", ref paramArray, "accounts", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[AP_GetLastPaymentInfoForClient]", ref paramArray, "accounts", ref ds, ref erMsg)) {
                     return false;
                 }
             }
@@ -761,7 +761,7 @@ namespace APData
 
                 // The log names LoadLastPaymentGLAccountForClient and builds the code as "APLD-16"
                 // + "A : ", giving "Error APLD-16A : ...".
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-16" + "A : " + "LoadLastPaymentGLAccountForClient", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-16" + "A : " + "LoadLastPaymentGLAccountForClient", _AppConn.UserID);
                 erMsg = "Error loading last payment GL account from the database.";
                 return false;
             }
@@ -791,7 +791,7 @@ namespace APData
                 var paramArray = GetParams_CheckInvoiceNumberForDuplicates(iClientID, iPayeeID, ePayeeType, iInvoiceID, sInvoiceNumber);
 
                 // The array is passed by value here, unlike the ref used for ExecuteSPFill calls.
-                if (!_DT.ExecuteSPScalarInteger("[AP_CheckInvoiceNumberUsage]", paramArray, out iCount, out erMsg)) {
+                if (!_DT.ExecuteSPScalarInteger("[AP_CheckInvoiceNumberUsage]", paramArray, ref iCount, ref erMsg)) {
                     return false;
                 }
             }
@@ -800,7 +800,7 @@ namespace APData
 
                 // The concatenation produces "Error APLD-1000 : CheckInvoiceNumberForDuplicates".
                 // This shares the 1000 code with the workflow-definition loaders.
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-100" + "0 : " + "CheckInvoiceNumberForDuplicates", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-100" + "0 : " + "CheckInvoiceNumberForDuplicates", _AppConn.UserID);
                 erMsg = "Error checking for duplicate Invoice Numbers in the database.";
                 return false;
             }
@@ -823,7 +823,7 @@ namespace APData
         {
             try {
                 var paramArray = GetParams_LoadVendorCodeLineItems(iVendorID, iClientID);
-                if (!_DT.ExecuteSPFill("[LoadVendorCodeClientLinks]", ref paramArray, "vc", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[LoadVendorCodeClientLinks]", ref paramArray, "vc", ref ds, ref erMsg)) {
                     return false;
                 }
 
@@ -831,7 +831,7 @@ namespace APData
             catch (Exception ex) {
                 var olog = new ErrorReporting.Functions();
 
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-16" + "B : " + "LoadVendorCodeLineItems", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-16" + "B : " + "LoadVendorCodeLineItems", _AppConn.UserID);
                 erMsg = "Error loading vendor line item codes from the database.";
                 return false;
             }
@@ -853,14 +853,14 @@ namespace APData
         {
             try {
                 var paramArray = GetParams_LoadAPInvoiceActions(iInvoiceID);
-                if (!_DT.ExecuteSPFill("[LoadInvoiceActions]", ref paramArray, "InvoiceActions", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[LoadInvoiceActions]", ref paramArray, "InvoiceActions", ref ds, ref erMsg)) {
                     return false;
                 }
             }
             catch (Exception ex) {
                 var olog = new ErrorReporting.Functions();
 
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-16" + ".5 : " + "LoadAPInvoiceActions", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-16" + ".5 : " + "LoadAPInvoiceActions", _AppConn.UserID);
                 erMsg = "Error loading Invoice Actions.";
                 return false;
             }
@@ -885,14 +885,14 @@ namespace APData
             try {
                 var paramArray = GetParams_LoadAssignedClients();
 
-                if (!_DT.ExecuteSPFill("[LoadAssignedClientsShortNew]", ref paramArray, "Clients", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[LoadAssignedClientsShortNew]", ref paramArray, "Clients", ref ds, ref erMsg)) {
                     return false;
                 }
             }
             catch (Exception ex) {
                 var olog = new ErrorReporting.Functions();
 
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-17" + " : " + "LoadAssignedClients", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-17" + " : " + "LoadAssignedClients", _AppConn.UserID);
                 erMsg = "Error loading user's assigned Clients from the database.";
                 return false;
             }
@@ -938,7 +938,7 @@ namespace APData
 
             try
             {
-                if (_DT.ExecuteSPFill("[LoadDocuments]", ref paramArray, "Documents", out oDataSet, out sErrMessage))
+                if (_DT.ExecuteSPFill("[LoadDocuments]", ref paramArray, "Documents", ref oDataSet, ref sErrMessage))
                 {
                     // The procedure can succeed yet return no "Documents" table. This check keeps
                     // that case from throwing and returns the empty list.
@@ -960,7 +960,7 @@ namespace APData
                 var olog = new ErrorReporting.Functions();
                 // This tag has no separator, giving "APLD-20GetDocumentsFromDb". APLD-20 is also
                 // used by LoadAllGLRecordsForInvoice.
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "APLD-20" + "GetDocumentsFromDb", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "APLD-20" + "GetDocumentsFromDb", _AppConn.UserID);
 
                 // The original exception is kept as InnerException. Callers see a fixed message
                 // and can still reach the cause.
@@ -988,13 +988,13 @@ namespace APData
                 }
                 var paramArray = GetParams_LoadAPInvoiceLineItems(iInvoiceID);
 
-                if (!_DT.ExecuteSPFill("[GetLineItemsByInvoiceID]", ref paramArray, "LineItems", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[GetLineItemsByInvoiceID]", ref paramArray, "LineItems", ref ds, ref erMsg)) {
                     return false;
                 }
             }
             catch (Exception ex) {
                 var olog = new ErrorReporting.Functions();
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-18" + " : " + "LoadAPInvoiceLineItems", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-18" + " : " + "LoadAPInvoiceLineItems", _AppConn.UserID);
                 erMsg = "Error loading Invoice Line Items from the database.";
                 return false;
             }
@@ -1017,13 +1017,13 @@ namespace APData
                 }
                 var paramArray = GetParams_LoadGLAccountBudgetInfo(iAccountID);
 
-                if (!_DT.ExecuteSPFill("[LoadBudgetBalanceforAcctID]", ref paramArray, "BudgetInfo", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[LoadBudgetBalanceforAcctID]", ref paramArray, "BudgetInfo", ref ds, ref erMsg)) {
                     return false;
                 }
             }
             catch (Exception ex) {
                 var olog = new ErrorReporting.Functions();
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-19" + " : " + "LoadGLAccountBudgetInfo", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-19" + " : " + "LoadGLAccountBudgetInfo", _AppConn.UserID);
                 erMsg = "Error loading budget info from the database.";
                 return false;
             }
@@ -1040,7 +1040,7 @@ namespace APData
         {
             var ds = new DataSet();
             string sErrMessage = "";
-            if (!_DT.ExecuteSPFill("[LoadClientClosings]", "ClientSettings", out ds, out sErrMessage)) {
+            if (!_DT.ExecuteSPFill("[LoadClientClosings]", "ClientSettings", ref ds, ref sErrMessage)) {
                 throw new Exception(sErrMessage);
             }
             return ds;
@@ -1054,7 +1054,7 @@ namespace APData
             var ds = new DataSet();
             string sErrMessage = "";
             try {
-                if (!_DT.ExecuteSPFill("[LoadMgmtCoSettings]", "MgmtSettings", out ds, out sErrMessage)) {
+                if (!_DT.ExecuteSPFill("[LoadMgmtCoSettings]", "MgmtSettings", ref ds, ref sErrMessage)) {
                     throw new Exception(sErrMessage);
                 }
             }
@@ -1080,13 +1080,13 @@ namespace APData
                     return false;
                 }
                 var paramArray = GetParams_LoadAllGLRecordsForInvoice(iInvoiceID);
-                if (!_DT.ExecuteSPFill("[AP_LoadGLEntriesForInvoice]", ref paramArray, "gl", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[AP_LoadGLEntriesForInvoice]", ref paramArray, "gl", ref ds, ref erMsg)) {
                     return false;
                 }
             }
             catch (Exception ex) {
                 var olog = new ErrorReporting.Functions();
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-20" + " : " + "LoadAllGLRecordsForInvoice", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-20" + " : " + "LoadAllGLRecordsForInvoice", _AppConn.UserID);
                 erMsg = "Error loading GL records for invoice from the database.";
                 return false;
             }
@@ -1135,7 +1135,7 @@ namespace APData
             var ps = PaymentValidationErrorParameters(dtPaymentDate, bOverrideValidation, iPaymentType);
             // The && stops before ds.Tables is read when the call fails, so ds is only touched
             // after a success.
-            if ((_DT.ExecuteSPFillWithTableInputs(tables, ps, "[LoadPaymentValidationErrors]", out ds, out sErrMessage)) && (ds.Tables["results"] != null))
+            if ((_DT.ExecuteSPFillWithTableInputs(tables, ps, "[LoadPaymentValidationErrors]", ref ds, ref sErrMessage)) && (ds.Tables["results"] != null))
             {
                 return ds.Tables["results"];
             }
@@ -1157,7 +1157,7 @@ namespace APData
 
             try
             {
-                if (!_DT.ExecuteSPFill("[LoadPaymentByID]", ref paramArray, "payments", out ds, out sErrMessage))
+                if (!_DT.ExecuteSPFill("[LoadPaymentByID]", ref paramArray, "payments", ref ds, ref sErrMessage))
                 {
                     throw new Exception(sErrMessage);
                 }
@@ -1184,7 +1184,7 @@ namespace APData
 
             try
             {
-                if (!_DT.ExecuteSPFill("[GetCheckImages]", ref paramArray, "checkimages", out ds, out sErrMessage))
+                if (!_DT.ExecuteSPFill("[GetCheckImages]", ref paramArray, "checkimages", ref ds, ref sErrMessage))
                 {
                     throw new Exception(sErrMessage);
                 }
@@ -1205,7 +1205,7 @@ namespace APData
                         iID = (int)dr["PaymentImageID"];
                         // Each image is fetched by its own ID in a separate round trip. One failed
                         // download throws and discards every image already fetched.
-                        if (!_DT.DownloadObject(out b, "PaymentImages", "PaymentImageID", "ImageBLOB", ref iID, out sErrMessage))
+                        if (!_DT.DownloadObject(ref b, "PaymentImages", "PaymentImageID", "ImageBLOB", ref iID, ref sErrMessage))
                         {
                             throw new Exception(sErrMessage);
                         }
@@ -1238,7 +1238,7 @@ namespace APData
             paramArray[0] = BuildParam.BuildParam(System.Data.OleDb.OleDbType.Integer, iInvoiceID, "@in_InvoiceID", ParameterDirection.Input);
 
             string sErrMessage = "";
-            if (!_DT.ExecuteSPFill("[AP_LoadAppliedPaymentsByInvoiceID]", ref paramArray, "appliedpayments", out ds, out sErrMessage))
+            if (!_DT.ExecuteSPFill("[AP_LoadAppliedPaymentsByInvoiceID]", ref paramArray, "appliedpayments", ref ds, ref sErrMessage))
             {
                 throw new Exception(sErrMessage);
             }
@@ -1264,7 +1264,7 @@ namespace APData
 
             try
             {
-                if (!_DT.ExecuteSPFill("[AP_LoadPaymentInvoices]", ref paramArray, "invoices", out ds, out sErrMessage))
+                if (!_DT.ExecuteSPFill("[AP_LoadPaymentInvoices]", ref paramArray, "invoices", ref ds, ref sErrMessage))
                 {
                     throw new Exception(sErrMessage);
                 }
@@ -1291,7 +1291,7 @@ namespace APData
             paramArray[0] = BuildParam.BuildParam(System.Data.OleDb.OleDbType.Integer, iPaymentID, "@in_PaymentID", ParameterDirection.Input);
 
             try {
-                if (!_DT.ExecuteSPFill("[AP_LoadAppliedPaymentsByPaymentID]", ref paramArray, "appliedpayments", out ds, out errMsg)) {
+                if (!_DT.ExecuteSPFill("[AP_LoadAppliedPaymentsByPaymentID]", ref paramArray, "appliedpayments", ref ds, ref errMsg)) {
                     return false;
                 }
             }
@@ -1308,13 +1308,13 @@ namespace APData
         public bool LoadCheckSettings(int iClientID, ref DataSet ds, ref string erMsg)
         {
             try {
-                if (!_DT.ExecuteSPFill("[LoadCheckSettings]", "ckSet", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[LoadCheckSettings]", "ckSet", ref ds, ref erMsg)) {
                     return false;
                 }
             }
             catch (Exception ex) {
                 var olog = new ErrorReporting.Functions();
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-22" + " : " + "LoadCheckSettings", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-22" + " : " + "LoadCheckSettings", _AppConn.UserID);
                 erMsg = "Error loading check settings from the database.";
                 return false;
             }
@@ -1334,7 +1334,7 @@ namespace APData
 
             try
             {
-                if (!_DT.ExecuteSPFill("[AP_LoadPaymentIDsByInvoiceID]", ref paramArray, "paymentids", out ds, out sErrMessage))
+                if (!_DT.ExecuteSPFill("[AP_LoadPaymentIDsByInvoiceID]", ref paramArray, "paymentids", ref ds, ref sErrMessage))
                 {
                     throw new Exception(sErrMessage);
                 }
@@ -1370,13 +1370,13 @@ namespace APData
                     return false;
                 }
                 var paramArray = GetParams_LoadPayeeEmail(iPayeeID, ePayeeType);
-                if (!_DT.ExecuteSPFill("[GetEmailAddressesFromID]", ref paramArray, "emails", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[GetEmailAddressesFromID]", ref paramArray, "emails", ref ds, ref erMsg)) {
                     return false;
                 }
             }
             catch (Exception ex) {
                 var olog = new ErrorReporting.Functions();
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-23" + " : " + "LoadPayeeEmail", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-23" + " : " + "LoadPayeeEmail", _AppConn.UserID);
                 erMsg = "Error loading payee email info from the database.";
                 return false;
             }
@@ -1405,7 +1405,7 @@ namespace APData
             catch (Exception ex)
             {
                 var olog = new ErrorReporting.Functions();
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-24" + " : " + "CheckUserDefaultEmailClient", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-24" + " : " + "CheckUserDefaultEmailClient", _AppConn.UserID);
                 erMsg = "Error loading user email settings info from the database.";
                 return false;
             }
@@ -1428,7 +1428,7 @@ namespace APData
 
             try
             {
-                if (!_DT.ExecuteSPFill("[GetRecurringInvoices]", ref paramArray, "RecurringInvoices", out ds, out sErrMessage))
+                if (!_DT.ExecuteSPFill("[GetRecurringInvoices]", ref paramArray, "RecurringInvoices", ref ds, ref sErrMessage))
                 {
                     throw new Exception(sErrMessage);
                 }
@@ -1456,7 +1456,7 @@ namespace APData
 
             try
             {
-                if (!_DT.ExecuteSPFill("[GetRecurrenceByInvoiceID]", ref paramArray, "recurrences", out ds, out sErrMessage))
+                if (!_DT.ExecuteSPFill("[GetRecurrenceByInvoiceID]", ref paramArray, "recurrences", ref ds, ref sErrMessage))
                 {
                     throw new Exception(sErrMessage);
                 }
@@ -1479,7 +1479,7 @@ namespace APData
 
             try
             {
-                if (!_DT.ExecuteSPFill("LoadRecurringInvoiceCategories", "categories", out ds, out sErrMessage))
+                if (!_DT.ExecuteSPFill("LoadRecurringInvoiceCategories", "categories", ref ds, ref sErrMessage))
                 {
                     throw new Exception(sErrMessage);
                 }
@@ -1508,7 +1508,7 @@ namespace APData
 
             try
             {
-                if (!_DT.ExecuteSPFill("[GenerateInvoiceNumber]", ref paramArray, "invno", out ds, out sErrMessage))
+                if (!_DT.ExecuteSPFill("[GenerateInvoiceNumber]", ref paramArray, "invno", ref ds, ref sErrMessage))
                 {
                     throw new Exception(sErrMessage);
                 }
@@ -1536,7 +1536,7 @@ namespace APData
         {
             try
             {
-                if (!_DT.ExecuteSPFill("[APTEST_LoadInvoices]", "Invoices", out ds, out erMsg))
+                if (!_DT.ExecuteSPFill("[APTEST_LoadInvoices]", "Invoices", ref ds, ref erMsg))
                 {
                     return false;
                 }
@@ -1544,7 +1544,7 @@ namespace APData
             catch (Exception ex)
             {
                 var olog = new ErrorReporting.Functions();
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-TESTDATA" + " : " + "LoadAPInvoicesTestData", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-TESTDATA" + " : " + "LoadAPInvoicesTestData", _AppConn.UserID);
                 erMsg = "Error loading AP Invoice Test Data from the database.";
                 return false;
             }
@@ -1563,7 +1563,7 @@ namespace APData
             try
             {
                 string s = string.Format("SELECT dbo.GetNextCheckNum({0}, {1})", iClientID, iAccountID);
-                if (!_DT.SelectScalarInteger(s, out result, out sErrMessage))
+                if (!_DT.SelectScalarInteger(s, ref result, ref sErrMessage))
                 {
                     throw new Exception(sErrMessage);
                 }
@@ -1596,7 +1596,7 @@ namespace APData
 
             try
             {
-                if (!_DT.ExecuteSPFill("[LoadRoleToRolePropertiesLookup]", ref paramArray, "roleproperties", out ds, out sErrMessage))
+                if (!_DT.ExecuteSPFill("[LoadRoleToRolePropertiesLookup]", ref paramArray, "roleproperties", ref ds, ref sErrMessage))
                 {
                     throw new Exception(sErrMessage);
                 }
@@ -1623,7 +1623,7 @@ namespace APData
 
             try
             {
-                if (!_DT.ExecuteSPFill("[LoadEmployee]", ref paramArray, "employee", out ds, out sErrMessage))
+                if (!_DT.ExecuteSPFill("[LoadEmployee]", ref paramArray, "employee", ref ds, ref sErrMessage))
                 {
                     throw new Exception(sErrMessage);
                 }
@@ -1660,7 +1660,7 @@ namespace APData
                     return false;
                 }
                 var paramArray = GetParams_ClientID(iClientID);
-                if (!_DT.ExecuteSPFill("[LoadRentalAPPostingCodes]", ref paramArray, "pc", out ds, out erMsg))
+                if (!_DT.ExecuteSPFill("[LoadRentalAPPostingCodes]", ref paramArray, "pc", ref ds, ref erMsg))
                 {
                     return false;
                 }
@@ -1668,7 +1668,7 @@ namespace APData
             catch (Exception ex)
             {
                 var olog = new ErrorReporting.Functions();
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-300" + " : " + "LoadPostingCodesForRentalClient", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-300" + " : " + "LoadPostingCodesForRentalClient", _AppConn.UserID);
                 erMsg = "Error loading posting code info from the database.";
                 return false;
             }
@@ -1689,7 +1689,7 @@ namespace APData
                     return false;
                 }
                 var paramArray = GetParams_ClientID(iClientID);
-                if (!_DT.ExecuteSPFill("[LoadRentalOwnersForAP]", ref paramArray, "accounts", out ds, out erMsg))
+                if (!_DT.ExecuteSPFill("[LoadRentalOwnersForAP]", ref paramArray, "accounts", ref ds, ref erMsg))
                 {
                     return false;
                 }
@@ -1697,7 +1697,7 @@ namespace APData
             catch (Exception ex)
             {
                 var olog = new ErrorReporting.Functions();
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error APLD-300" + " : " + "LoadRentalAccountsForClient", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error APLD-300" + " : " + "LoadRentalAccountsForClient", _AppConn.UserID);
                 erMsg = "Error loading rental accounts info from the database.";
                 return false;
             }
@@ -1711,13 +1711,13 @@ namespace APData
         public bool GetClientVendorIDs(ref DataSet ds, ref string erMsg)
         {
             try {
-                if (!_DT.ExecuteSPFill("[AP_GetClientVendorIDs]", "vids", out ds, out erMsg)) {
+                if (!_DT.ExecuteSPFill("[AP_GetClientVendorIDs]", "vids", ref ds, ref erMsg)) {
                     return false;
                 }
             }
             catch (Exception ex) {
                 var olog = new ErrorReporting.Functions();
-                olog.LogError(Enums.ObjectTypes.Management_Company, 0, ex.ToString(), ex.StackTrace, "Error CLNT-001" + " : " + "GetClientVendorIDs", _AppConn.UserID);
+                olog.LogError(Enums.ObjectTypes.Site, 0, ex.ToString(), ex.StackTrace, "Error CLNT-001" + " : " + "GetClientVendorIDs", _AppConn.UserID);
                 erMsg = "Error loading Client's Vendor IDs from the database.";
                 return false;
             }
@@ -1735,7 +1735,7 @@ namespace APData
 
             try
             {
-                if (!_DT.ExecuteSPFill("[LoadDataAudit]", "modlog", out ds, out sErrMessage))
+                if (!_DT.ExecuteSPFill("[LoadDataAudit]", "modlog", ref ds, ref sErrMessage))
                 {
                     throw new Exception(sErrMessage);
                 }

@@ -12,7 +12,7 @@ using CaliberData;
 using CommonClasses;
 using ErrorReporting;
 using AlmeVo;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using SharedObjects;
 using Abstracts.General;
 using static AlmeVo.BuildParam;
@@ -100,7 +100,7 @@ namespace APData
                 // receives a fixed message and false, never the exception.
                 ErrorReporting.Functions clsError = new ErrorReporting.Functions();
                 string strMess = "Error APSF-01 : ";
-                clsError.LogError(ObjectTypes.Blank, 0, ex.ToString(), ex.StackTrace,
+                clsError.LogError(ObjectTypes.None, 0, ex.ToString(), ex.StackTrace,
                                   strMess + "SaveAdvancedSetup", _AppConn.UserID);
                 erMsg = "Error saving Advanced Setup to the database.";
                 return false;
@@ -146,7 +146,7 @@ namespace APData
             {
                 ErrorReporting.Functions clsError = new ErrorReporting.Functions();
                 string strMess = "Error APSF-02 : ";
-                clsError.LogError(ObjectTypes.Blank, 0, ex.ToString(), ex.StackTrace,
+                clsError.LogError(ObjectTypes.None, 0, ex.ToString(), ex.StackTrace,
                                   strMess + "SaveAPClientLink", _AppConn.UserID);
                 erMsg = "Error saving AP Client Link to the database.";
                 return false;
@@ -205,7 +205,7 @@ namespace APData
             {
                 ErrorReporting.Functions clsError = new ErrorReporting.Functions();
                 string strMess = "Error APSF-03 : ";
-                clsError.LogError(ObjectTypes.Blank, 0, ex.ToString(), ex.StackTrace,
+                clsError.LogError(ObjectTypes.None, 0, ex.ToString(), ex.StackTrace,
                                   strMess + "SaveAPProcess", _AppConn.UserID);
                 erMsg = "Error saving AP Process to the database.";
                 return false;
@@ -274,7 +274,7 @@ namespace APData
             {
                 ErrorReporting.Functions clsError = new ErrorReporting.Functions();
                 string strMess = "Error APSF-04 : ";
-                clsError.LogError(ObjectTypes.Blank, 0, ex.ToString(), ex.StackTrace,
+                clsError.LogError(ObjectTypes.None, 0, ex.ToString(), ex.StackTrace,
                                   strMess + "SaveProcessStage", _AppConn.UserID);
                 erMsg = "Error saving Process Stage to the database.";
                 return false;
@@ -360,7 +360,7 @@ namespace APData
             {
                 ErrorReporting.Functions clsError = new ErrorReporting.Functions();
                 string strMess = "Error APSF-05 : ";
-                clsError.LogError(ObjectTypes.Blank, 0, ex.ToString(), ex.StackTrace,
+                clsError.LogError(ObjectTypes.None, 0, ex.ToString(), ex.StackTrace,
                                   strMess + "SaveInvoiceAction", _AppConn.UserID);
                 erMsg = "Error saving AP Action to the database.";
                 return false;
@@ -384,7 +384,7 @@ namespace APData
             {
                 ErrorReporting.Functions clsError = new ErrorReporting.Functions();
                 string strMess = "Error APSF-05 : ";
-                clsError.LogError(ObjectTypes.Blank, 0, ex.ToString(), ex.StackTrace,
+                clsError.LogError(ObjectTypes.None, 0, ex.ToString(), ex.StackTrace,
                                   strMess + "SaveInvoiceApproval", _AppConn.UserID);
                 erMsg = "Error saving AP Approval to the database.";
                 return false;
@@ -461,7 +461,7 @@ namespace APData
             {
                 ErrorReporting.Functions clsError = new ErrorReporting.Functions();
                 string strMess = "Error APSF-05 : ";
-                clsError.LogError(ObjectTypes.Blank, 0, ex.ToString(), ex.StackTrace,
+                clsError.LogError(ObjectTypes.None, 0, ex.ToString(), ex.StackTrace,
                                   strMess + "SaveAdditionalOptions", _AppConn.UserID);
                 erMsg = "Error saving AP Additional Options to the database.";
                 return false;
@@ -518,7 +518,7 @@ namespace APData
             {
                 ErrorReporting.Functions clsError = new ErrorReporting.Functions();
                 string strMess = "Error APSF-06 : ";
-                clsError.LogError(ObjectTypes.Blank, 0, ex.ToString(), ex.StackTrace,
+                clsError.LogError(ObjectTypes.None, 0, ex.ToString(), ex.StackTrace,
                                   strMess + "SaveAPInvoice", _AppConn.UserID);
                 erMsg = "Error saving AP Invoice to the database.";
                 return false;
@@ -686,7 +686,7 @@ namespace APData
             {
                 ErrorReporting.Functions clsError = new ErrorReporting.Functions();
                 string strMess = "Error APSF-07 : ";
-                clsError.LogError(ObjectTypes.Blank, 0, ex.ToString(), ex.StackTrace,
+                clsError.LogError(ObjectTypes.None, 0, ex.ToString(), ex.StackTrace,
                                   strMess + "SaveAPInvoiceDetails", _AppConn.UserID);
                 erMsg = "Error saving AP Invoice Details to the database.";
                 return false;
@@ -735,7 +735,7 @@ namespace APData
             {
                 ErrorReporting.Functions clsError = new ErrorReporting.Functions();
                 string strMess = "Error APSF-08 : ";
-                clsError.LogError(ObjectTypes.Blank, 0, ex.ToString(), ex.StackTrace,
+                clsError.LogError(ObjectTypes.None, 0, ex.ToString(), ex.StackTrace,
                                   strMess + "SaveAPInvoiceDates", _AppConn.UserID);
                 erMsg = "Error saving AP Invoice Dates to the database.";
                 return false;
@@ -844,7 +844,7 @@ namespace APData
             {
                 ErrorReporting.Functions clsError = new ErrorReporting.Functions();
                 string strMess = "Error APSF-09 : ";
-                clsError.LogError(ObjectTypes.Blank, 0, ex.ToString(), ex.StackTrace,
+                clsError.LogError(ObjectTypes.None, 0, ex.ToString(), ex.StackTrace,
                                   strMess + "SaveApInvoiceLineItem", _AppConn.UserID);
                 erMsg = "Error saving AP Invoice Line Item to the database.";
                 return false;
@@ -919,17 +919,17 @@ namespace APData
                     docSaved = oDoc.Delete(connParams, ref erMsg);
                     break;
 
-                case ObjectStates.InMemory:
+                case ObjectStates.New:
                     docSaved = oDoc.Save(connParams, ref erMsg);
                     break;
 
-                case ObjectStates.InComplete:
+                case ObjectStates.Modified:
                     // An incomplete document is saved without uploading its content, unlike the
                     // in-memory case.
                     docSaved = oDoc.SaveNoUpload(connParams, ref erMsg);
                     break;
 
-                case ObjectStates.Saved:
+                case ObjectStates.NoChange:
                     // An already-saved document counts as success without a database call.
                     docSaved = true;
                     break;
@@ -997,7 +997,7 @@ namespace APData
             // Only these payment types are sent with the manual flag set; every other payment type
             // goes to the procedure with @Manual false. Any new PaymentTypes member stays
             // non-manual unless it is added to this list.
-            if (ePaymentType == PaymentTypes.Check || ePaymentType == PaymentTypes.Debit || ePaymentType == PaymentTypes.CreditCard || ePaymentType == PaymentTypes.ACH_EFT || ePaymentType == PaymentTypes.Zero)
+            if (ePaymentType == PaymentTypes.Check || ePaymentType == PaymentTypes.ManualCheck || ePaymentType == PaymentTypes.CreditCard || ePaymentType == PaymentTypes.ACH || ePaymentType == PaymentTypes.SystemCredit)
                 manualCheck = true;
 
             paymentTypeID = (int)ePaymentType;
@@ -1430,7 +1430,7 @@ namespace APData
             {
                 ErrorReporting.Functions clsError = new ErrorReporting.Functions();
                 string strMess = "Error APSF-20 : ";
-                clsError.LogError(ObjectTypes.Blank, 0, ex.ToString(), ex.StackTrace,
+                clsError.LogError(ObjectTypes.None, 0, ex.ToString(), ex.StackTrace,
                                   strMess + "SaveClientLastPaymentInfo", _AppConn.UserID);
                 erMsg = "Error saving last client payment options to the database.";
                 return false;
@@ -1574,7 +1574,7 @@ namespace APData
             {
                 ErrorReporting.Functions clsError = new ErrorReporting.Functions();
                 string strMess = "Error APSF-21 : ";
-                clsError.LogError(ObjectTypes.Blank, 0, ex.ToString(), ex.StackTrace,
+                clsError.LogError(ObjectTypes.None, 0, ex.ToString(), ex.StackTrace,
                                   strMess + "ValidateVendorLineItemCode", _AppConn.UserID);
                 erMsg = "Error validating vendor line item code to the database.";
                 return false;
@@ -1747,7 +1747,7 @@ namespace APData
             return new ArrayList()
             {
                 BuildParam(OleDbType.Integer, 0, "@PayeeID", ParameterDirection.Input, 0),
-                BuildParam(OleDbType.Integer, (int)ObjectTypes.AP_OtherPayee, "@PayeeType", ParameterDirection.Input, 0),
+                BuildParam(OleDbType.Integer, (int)ObjectTypes.None, "@PayeeType", ParameterDirection.Input, 0),
                 BuildParam(OleDbType.VarChar, sName, "@PayeeName", ParameterDirection.Input, 0),
                 BuildParam(OleDbType.Integer, iClientID, "@ClientID", ParameterDirection.Input, 0),
                 BuildParam(OleDbType.VarChar, sAddr1, "@Address1", ParameterDirection.Input, 0),
@@ -1794,7 +1794,7 @@ namespace APData
             {
                 ErrorReporting.Functions clsError = new ErrorReporting.Functions();
                 string strMess = "Error APSF-22 : ";
-                clsError.LogError(ObjectTypes.Blank, 0, ex.ToString(), ex.StackTrace,
+                clsError.LogError(ObjectTypes.None, 0, ex.ToString(), ex.StackTrace,
                                   strMess + "SaveOtherPayee", _AppConn.UserID);
                 erMsg = "Error saving Other Payee to the database.";
                 return false;

@@ -109,17 +109,17 @@ namespace UtilityForms
 
                 switch (mSettings.FieldLengthType)
                 {
-                    case FieldLengthTypes.MaxFieldLength:
+                    case FieldLengthTypes.Any:
                         this.rgFieldSize.SelectedIndex = 0;
                         break;
-                    case FieldLengthTypes.MaxLength:
+                    case FieldLengthTypes.Max:
                         this.rgFieldSize.SelectedIndex = 1;
                         // The spinner value is set only for the type being loaded. The other
                         // length spinner keeps its designer default of 0.
                         this.seMaxLen.EditValue = mSettings.FieldLength;
 
                         break;
-                    case FieldLengthTypes.FixedLength:
+                    case FieldLengthTypes.Fixed:
                         this.rgFieldSize.SelectedIndex = 2;
                         this.seFixedLen.EditValue = mSettings.FieldLength;
                         this.txtFillChar.EditValue = mSettings.FillChar;
@@ -139,30 +139,30 @@ namespace UtilityForms
 
                 switch (mSettings.TransformType)
                 {
-                    case TransFormTypes.DoNotModify:
+                    case TransFormTypes.None:
                         this.rdoDoNotTransform.Checked = true;
                         // Each load case checks its button and then calls disableRadioButtons, so
                         // the enabled state of the editors matches the loaded type. The Checked
                         // assignment above may already have raised the same call through the
                         // button's handler.
-                        this.disableRadioButtons(this.rdoDoNotTransform, TransFormTypes.DoNotModify);
+                        this.disableRadioButtons(this.rdoDoNotTransform, TransFormTypes.None);
                         break;
-                    case TransFormTypes.ParseAndFormat:
+                    case TransFormTypes.ParseRx:
                         this.rdoSplitAsRegex.Checked = true;
 
                         this.txtRegEx.EditValue = mSettings.ParsingExpression;
                         this.txtOutput.EditValue = mSettings.FormattedOutput;
 
-                        this.disableRadioButtons(this.rdoSplitAsRegex, TransFormTypes.ParseAndFormat);
+                        this.disableRadioButtons(this.rdoSplitAsRegex, TransFormTypes.ParseRx);
                         break;
-                    case TransFormTypes.ParseAndFormatDate:
+                    case TransFormTypes.DateParse:
                         this.rdoDate.Checked = true;
 
                         this.txtDate.EditValue = mSettings.FormattedOutput;
 
-                        this.disableRadioButtons(this.rdoDate, TransFormTypes.ParseAndFormatDate);
+                        this.disableRadioButtons(this.rdoDate, TransFormTypes.DateParse);
                         break;
-                    case TransFormTypes.ParseAndFormatNumber:
+                    case TransFormTypes.NumericParse:
                         this.rdoFormatNumericData.Checked = true;
 
                         this.chkAddDecimals.Checked = mSettings.InsertDecimal;
@@ -173,10 +173,10 @@ namespace UtilityForms
                         if (mSettings.InsertDecimal)
                             this.ndDecimalPlaces.EditValue = mSettings.FormattedOutput;
 
-                        this.disableRadioButtons(this.rdoFormatNumericData, TransFormTypes.ParseAndFormatNumber);
+                        this.disableRadioButtons(this.rdoFormatNumericData, TransFormTypes.NumericParse);
 
                         break;
-                    case TransFormTypes.ParseAndFormatBool:
+                    case TransFormTypes.Boolean:
                         this.rdoBoolData.Checked = true;
 
                         // For boolean transforms the "true" text is kept in ParsingExpression and
@@ -184,7 +184,7 @@ namespace UtilityForms
                         // a different meaning. Save writes them back the same way.
                         this.txtTrueValue.EditValue = mSettings.ParsingExpression.ToString();
                         this.txtFalseValue.EditValue = mSettings.FormattedOutput.ToString();
-                        this.disableRadioButtons(this.rdoBoolData, TransFormTypes.ParseAndFormatBool);
+                        this.disableRadioButtons(this.rdoBoolData, TransFormTypes.Boolean);
 
                         break;
 
@@ -219,7 +219,7 @@ namespace UtilityForms
                 // unchanged.
                 switch (mSettings.FieldLengthType)
                 {
-                    case FieldLengthTypes.FixedLength:
+                    case FieldLengthTypes.Fixed:
                         mSettings.FieldLength = Convert.ToInt32(this.seFixedLen.EditValue);
                         mSettings.FillChar = this.txtFillChar.EditValue.ToString();
 
@@ -236,7 +236,7 @@ namespace UtilityForms
                         }
 
                         break;
-                    case FieldLengthTypes.MaxLength:
+                    case FieldLengthTypes.Max:
                         mSettings.FieldLength = Convert.ToInt32(this.seMaxLen.EditValue);
                         break;
                 }
@@ -248,12 +248,12 @@ namespace UtilityForms
 
                 switch (mSettings.TransformType)
                 {
-                    case TransFormTypes.ParseAndFormatDate:
+                    case TransFormTypes.DateParse:
                         mSettings.FormattedOutput = this.txtDate.Text;
                         break;
                     // InsertDecimal is only ever set to true here. Unchecking the box leaves an
                     // earlier true value and the earlier FormattedOutput in place.
-                    case TransFormTypes.ParseAndFormatNumber:
+                    case TransFormTypes.NumericParse:
                         if (this.chkAddDecimals.Checked)
                         {
                             mSettings.InsertDecimal = true;
@@ -262,11 +262,11 @@ namespace UtilityForms
                         }
 
                         break;
-                    case TransFormTypes.ParseAndFormat:
+                    case TransFormTypes.ParseRx:
                         mSettings.ParsingExpression = this.txtRegEx.Text;
                         mSettings.FormattedOutput = this.txtOutput.Text;
                         break;
-                    case TransFormTypes.ParseAndFormatBool:
+                    case TransFormTypes.Boolean:
                         mSettings.ParsingExpression = this.txtTrueValue.EditValue.ToString();
                         if (this.txtFalseValue.EditValue != null)
                         {
@@ -351,7 +351,7 @@ namespace UtilityForms
 
                 switch (newType)
                 {
-                    case TransFormTypes.DoNotModify:
+                    case TransFormTypes.None:
                         this.rdoDate.Checked = false;
                         this.txtDate.Enabled = false;
 
@@ -369,7 +369,7 @@ namespace UtilityForms
                         break;
 
 
-                    case TransFormTypes.ParseAndFormatDate:
+                    case TransFormTypes.DateParse:
                         this.rdoDate.Checked = true;
                         this.txtDate.Enabled = true;
 
@@ -387,7 +387,7 @@ namespace UtilityForms
                         this.txtFalseValue.Enabled = false;
 
                         break;
-                    case TransFormTypes.ParseAndFormatNumber:
+                    case TransFormTypes.NumericParse:
                         this.rdoDate.Checked = false;
                         this.txtDate.Enabled = false;
 
@@ -406,7 +406,7 @@ namespace UtilityForms
                         this.txtFalseValue.Enabled = false;
                         break;
 
-                    case TransFormTypes.ParseAndFormat:
+                    case TransFormTypes.ParseRx:
                         this.rdoDate.Checked = false;
                         this.txtDate.Enabled = false;
 
@@ -426,7 +426,7 @@ namespace UtilityForms
 
                         break;
 
-                    case TransFormTypes.ParseAndFormatBool:
+                    case TransFormTypes.Boolean:
                         this.rdoDate.Checked = false;
                         this.txtDate.Enabled = false;
 
@@ -484,15 +484,15 @@ namespace UtilityForms
             switch (this.rgFieldSize.SelectedIndex)
             {
                 case 0:
-                    mSettings.FieldLengthType = FieldLengthTypes.MaxFieldLength;
+                    mSettings.FieldLengthType = FieldLengthTypes.Any;
                     break;
                 case 1:
-                    mSettings.FieldLengthType = FieldLengthTypes.MaxLength;
+                    mSettings.FieldLengthType = FieldLengthTypes.Max;
                     this.seMaxLen.Enabled = true;
 
                     break;
                 case 2:
-                    mSettings.FieldLengthType = FieldLengthTypes.FixedLength;
+                    mSettings.FieldLengthType = FieldLengthTypes.Fixed;
                     this.pnlFixedLen.Enabled = true;
                     break;
             }
@@ -519,22 +519,22 @@ namespace UtilityForms
 
         private void rdoDoNotTransform_CheckedChanged(object sender, EventArgs e)
         {
-            this.disableRadioButtons(this.rdoDoNotTransform, TransFormTypes.DoNotModify);
+            this.disableRadioButtons(this.rdoDoNotTransform, TransFormTypes.None);
         }
 
         private void rdoSplitAsRegex_CheckedChanged(object sender, EventArgs e)
         {
-            this.disableRadioButtons(this.rdoSplitAsRegex, TransFormTypes.ParseAndFormat);
+            this.disableRadioButtons(this.rdoSplitAsRegex, TransFormTypes.ParseRx);
         }
 
         private void rdoDate_CheckedChanged(object sender, EventArgs e)
         {
-            this.disableRadioButtons(this.rdoDate, TransFormTypes.ParseAndFormatDate);
+            this.disableRadioButtons(this.rdoDate, TransFormTypes.DateParse);
         }
 
         private void rdoFormatNumericData_CheckedChanged(object sender, EventArgs e)
         {
-            this.disableRadioButtons(this.rdoFormatNumericData, TransFormTypes.ParseAndFormatNumber);
+            this.disableRadioButtons(this.rdoFormatNumericData, TransFormTypes.NumericParse);
         }
 
         private void chkAllowSpecialChars_CheckedChanged(object sender, EventArgs e)
@@ -566,7 +566,7 @@ namespace UtilityForms
 
         private void radioButton1_CheckedChanged(object sender, EventArgs e)
         {
-            this.disableRadioButtons(this.rdoBoolData, TransFormTypes.ParseAndFormatBool);
+            this.disableRadioButtons(this.rdoBoolData, TransFormTypes.Boolean);
         }
 
         protected override void Dispose(bool disposing)

@@ -214,13 +214,13 @@ namespace UtilityForms
                     // indexes back the same way.
                     switch (mCF.FileType)
                     {
-                        case FileOutputType.Lockbox:
+                        case FileOutputType.Validation:
                             rgOutputType.SelectedIndex = 0;
                             break;
-                        case FileOutputType.Coupons:
+                        case FileOutputType.Coupon:
                             rgOutputType.SelectedIndex = 1;
                             break;
-                        case FileOutputType.Statements:
+                        case FileOutputType.Statement:
                             rgOutputType.SelectedIndex = 2;
                             break;
                         case FileOutputType.StopFile:
@@ -247,25 +247,25 @@ namespace UtilityForms
                             cbUseOnlyDefault.Enabled = false;
                             cbUseOnlyDefault.Checked = false;
                             break;
-                        case AccountNumberTypes.TenDigitOnly:
+                        case AccountNumberTypes.TenDigitDefaultOnly:
                             cb9DigitAccount.Checked = false;
                             cb10Digit.Checked = true;
                             cbUseOnlyDefault.Enabled = true;
                             cbUseOnlyDefault.Checked = true;
                             break;
-                        case AccountNumberTypes.TenDigitNoFallBack:
+                        case AccountNumberTypes.TenDigitAll:
                             cb9DigitAccount.Checked = false;
                             cb10Digit.Checked = true;
                             cbUseOnlyDefault.Enabled = true;
                             cbUseOnlyDefault.Checked = false;
                             break;
-                        case AccountNumberTypes.NineDigitTenDigitOnly:
+                        case AccountNumberTypes.NineAndTenDefaultOnly:
                             cb9DigitAccount.Checked = true;
                             cb10Digit.Checked = true;
                             cbUseOnlyDefault.Enabled = true;
                             cbUseOnlyDefault.Checked = true;
                             break;
-                        case AccountNumberTypes.NineDigitTenDigit:
+                        case AccountNumberTypes.NineAndTenAll:
                             cb9DigitAccount.Checked = true;
                             cb10Digit.Checked = true;
                             cbUseOnlyDefault.Enabled = true;
@@ -290,19 +290,19 @@ namespace UtilityForms
                     // Custom) and the mapping in rgExtension_SelectedIndexChanged.
                     switch (mCF.ExtType)
                     {
-                        case ExtensionType.TXT:
+                        case ExtensionType.txt:
                             rgExtension.SelectedIndex = 0;                  
                             break;
-                        case ExtensionType.CSV:
+                        case ExtensionType.csv:
                             rgExtension.SelectedIndex = 1;                            
                             break;
-                        case ExtensionType.XLS:
+                        case ExtensionType.xls:
                             rgExtension.SelectedIndex = 2;                            
                             break;
-                        case ExtensionType.PAN:
+                        case ExtensionType.pan:
                             rgExtension.SelectedIndex = 3;                            
                             break;
-                        case ExtensionType.Custom:
+                        case ExtensionType.custom:
                             rgExtension.SelectedIndex = 4;                            
                             break;
                         default:
@@ -339,7 +339,7 @@ namespace UtilityForms
                 FileOutputType outputType = mCF.FileType;
                 // A stop file offers the same columns as a Lockbox output, so the lookup is made
                 // with Lockbox as the type.
-                if (mCF.FileType == FileOutputType.StopFile) { outputType = FileOutputType.Lockbox; }
+                if (mCF.FileType == FileOutputType.StopFile) { outputType = FileOutputType.Validation; }
                 val.Add(BuildParam.BuildParam(OleDbType.Integer, outputType, "@OutputType", ParameterDirection.Input, 0));
                 val.Add(BuildParam.BuildParam(OleDbType.Boolean, true, "@Defaults", ParameterDirection.Input, 0));
                 OleDbParameter[] param = (OleDbParameter[])val.ToArray(typeof(OleDbParameter));
@@ -463,7 +463,7 @@ namespace UtilityForms
             try
             {
                 bool visible = false;
-                if (mCF.ExtType == ExtensionType.Custom)
+                if (mCF.ExtType == ExtensionType.custom)
                 {
                     visible = true;
                 }
@@ -683,19 +683,19 @@ namespace UtilityForms
                 switch (rgExtension.SelectedIndex)
                 {
                     case 0:
-                        mCF.ExtType = ExtensionType.TXT;
+                        mCF.ExtType = ExtensionType.txt;
                         break;
                     case 1:
-                        mCF.ExtType = ExtensionType.CSV;
+                        mCF.ExtType = ExtensionType.csv;
                         break;
                     case 2:
-                        mCF.ExtType = ExtensionType.XLS;
+                        mCF.ExtType = ExtensionType.xls;
                         break;
                     case 3:
-                        mCF.ExtType = ExtensionType.PAN;
+                        mCF.ExtType = ExtensionType.pan;
                         break;
                     case 4:
-                        mCF.ExtType = ExtensionType.Custom;
+                        mCF.ExtType = ExtensionType.custom;
                         break;
                     default:
                         break;
@@ -753,7 +753,7 @@ namespace UtilityForms
                 mCF.LineReturnsEnabled = cbLineReturnsEnabled.Checked;
                 // A custom extension is only read when Custom is chosen. Otherwise the previous
                 // value is kept, and null is turned into an empty string.
-                if (mCF.ExtType == ExtensionType.Custom && txtExtension.EditValue != null)
+                if (mCF.ExtType == ExtensionType.custom && txtExtension.EditValue != null)
                 {
                     mCF.customExtension = txtExtension.EditValue.ToString();
                 }
@@ -770,11 +770,11 @@ namespace UtilityForms
                     {
                         if (cbUseOnlyDefault.Checked)
                         {
-                            mCF.AccountNumberType = AccountNumberTypes.NineDigitTenDigitOnly;
+                            mCF.AccountNumberType = AccountNumberTypes.NineAndTenDefaultOnly;
                         }
                         else
                         {
-                            mCF.AccountNumberType = AccountNumberTypes.NineDigitTenDigit;
+                            mCF.AccountNumberType = AccountNumberTypes.NineAndTenAll;
                         }
                     }
                     else
@@ -786,11 +786,11 @@ namespace UtilityForms
                 {
                     if (cbUseOnlyDefault.Checked)
                     {
-                        mCF.AccountNumberType = AccountNumberTypes.TenDigitOnly;
+                        mCF.AccountNumberType = AccountNumberTypes.TenDigitDefaultOnly;
                     }
                     else
                     {
-                        mCF.AccountNumberType = AccountNumberTypes.TenDigitNoFallBack;
+                        mCF.AccountNumberType = AccountNumberTypes.TenDigitAll;
                     }
                 }
                 else
@@ -893,15 +893,15 @@ namespace UtilityForms
                 switch (rgOutputType.SelectedIndex)
                 {
                     case 0:
-                        mCF.FileType = FileOutputType.Lockbox;
+                        mCF.FileType = FileOutputType.Validation;
                         stopFileSetUp(true);
                         break;
                     case 1:
-                        mCF.FileType = FileOutputType.Coupons;
+                        mCF.FileType = FileOutputType.Coupon;
                         stopFileSetUp(false);
                         break;
                     case 2:
-                        mCF.FileType = FileOutputType.Statements;
+                        mCF.FileType = FileOutputType.Statement;
                         stopFileSetUp(false);
                         break;
                     case 3:
@@ -909,7 +909,7 @@ namespace UtilityForms
                         stopFileSetUp(false);
                         break;
                     case 4:
-                        mCF.FileType = FileOutputType.SPFY;
+                        mCF.FileType = FileOutputType.PositivePay;
                         stopFileSetUp(false);
                         break;
                     default:

@@ -220,7 +220,7 @@ Public Class ACHDefinition
         mCmd = LoadParameterValues()
 
         ' An unchanged definition skips the procedure call but still saves its plans.
-        If mState = ObjectStates.Added Or mState = ObjectStates.Modified Then
+        If mState = ObjectStates.New Or mState = ObjectStates.Modified Then
             If Not DT.ExecuteSP("SaveACHDefinition", mCmd, eMsg) Then
                 ' Returning here leaves every payment plan unsaved.
                 MsgBox(eMsg, vbExclamation + vbOKOnly, "Save Error")
@@ -233,7 +233,7 @@ Public Class ACHDefinition
 
         ' Save all payment plan records.
         For Each mPP As ACHPaymentPlan In mPaymentPlans
-            If mPP.State = ObjectStates.Added Or mPP.State = ObjectStates.Modified Then
+            If mPP.State = ObjectStates.New Or mPP.State = ObjectStates.Modified Then
                 ' The parent ID is set after the definition is saved, so plans under a newly added
                 ' definition link to its new ID.
                 mPP.ACHDefinitionID = mID

@@ -1123,7 +1123,7 @@ Imports LoggingService
 
             ' Under accrual, the debit goes to this code's credit account and the credit to the
             ' charge code's debit account. Otherwise the charge code's own accounts are used.
-            If mARBasis = AlmeVo.Enums.AccountingBasis.AccrualBasis Then
+            If mARBasis = AlmeVo.Enums.AccountingBasis.Accrual Then
                 dAcctID = mPostingCode.CreditGLAcctID
                 cAcctID = ctrans.PostingCode(localDT).DebitGLAcctID
             Else

@@ -133,7 +133,7 @@ Public Class AlternateAddressXXX
     ' Brand new, so put it in an Add State
     Public Sub New()
         ' A new address stays in Add state until Save succeeds.
-        mObjectState = ObjectStates.Add
+        mObjectState = ObjectStates.New
     End Sub
 
     Public Sub New(ByVal dr As DataRow)
@@ -185,14 +185,14 @@ Public Class AlternateAddressXXX
         If mAddressID <= 0 Then
             mAddressID = iNull(pList(pList.Length - 1).Value)
         End If
-        mObjectState = ObjectStates.Nothing
+        mObjectState = ObjectStates.NoChange
         Return True
     End Function
 
     Public Function Delete(ByRef eMsg As String) As Boolean
         Dim sqlStr As String = ""
         ' DeleteObject takes the object type, the record ID and the user ID, in that order.
-        sqlStr = "EXEC DeleteObject " & iNull(ObjectTypes.AlternateAddress, 1) & ", " & iNull(mAddressID, 1) & ", " & iNull(gUsr.RefID, 1)
+        sqlStr = "EXEC DeleteObject " & iNull(ObjectTypes.ContactAlternateAddress, 1) & ", " & iNull(mAddressID, 1) & ", " & iNull(gUsr.RefID, 1)
         DT.ExecuteSQL(sqlStr, eMsg)
         Return True 'assume success
     End Function

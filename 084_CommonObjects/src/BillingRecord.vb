@@ -532,13 +532,13 @@ Public Class BillingRecord
                     ' previous month at 00:00:00 to its last day at 23:59:59.
                     dt2 = mNextPostingDate.AddDays(-1)
                     Select Case Frequency
-                        Case Frequencies.AN
+                        Case Frequencies.Annually
                             dt = mNextPostingDate.AddYears(-1)
-                        Case Frequencies.M
+                        Case Frequencies.Monthly
                             dt = mNextPostingDate.AddMonths(-1)
-                        Case Frequencies.Q
+                        Case Frequencies.Quarterly
                             dt = mNextPostingDate.AddMonths(-3)
-                        Case Frequencies.Sa
+                        Case Frequencies.SemiAnnually
                             dt = mNextPostingDate.AddMonths(-6)
                     End Select
                     dtStart = New Date(dt.Year, dt.Month, dt.Day, 0, 0, 0)

@@ -18,8 +18,8 @@ Public Class CFType
     Private mCFSearchTypeID As Integer = 0
     Private mCFDisplayName1 As String = ""
     Private mCFTemplateCode As String = ""
-    Private mCFDataType As CustomFieldTypes = CustomFieldTypes.eText
-    Private mCFTargetType As ObjectTypes = ObjectTypes.ClientBase
+    Private mCFDataType As CustomFieldTypes = CustomFieldTypes.Text
+    Private mCFTargetType As ObjectTypes = ObjectTypes.Client
     Private mCFSearchTypeName As String = ""
     Private mGlobal As Boolean = False
     Private mClientID As Integer = 0
@@ -158,15 +158,15 @@ Public Class CFType
     Public ReadOnly Property CFDataTypeString() As String
         Get
             Select Case mCFDataType
-                Case CustomFieldTypes.eCheckBox
+                Case CustomFieldTypes.Boolean
                     Return "True/False"
-                Case CustomFieldTypes.eDatePicker
+                Case CustomFieldTypes.Date
                     Return "Date"
-                Case CustomFieldTypes.eNumber
+                Case CustomFieldTypes.Integer
                     Return "Number"
-                Case CustomFieldTypes.eText
+                Case CustomFieldTypes.Text
                     Return "Text"
-                Case CustomFieldTypes.eTime
+                Case CustomFieldTypes.Time
                     Return "Time"
                 Case Else
                     Return "Undefined"
@@ -181,13 +181,13 @@ Public Class CFType
     Public ReadOnly Property TargetypeString() As String
         Get
             Select Case mCFTargetType
-                Case ObjectTypes.ClientBase
+                Case ObjectTypes.Client
                     Return "Clients"
-                Case ObjectTypes.GroupBase
+                Case ObjectTypes.Group
                     Return "Groups"
                 Case ObjectTypes.Unit
                     Return "Units"
-                Case ObjectTypes.Contacts
+                Case ObjectTypes.Contact
                     Return "Contacts"
                 Case ObjectTypes.UnitAccount
                     Return "Unit Accounts"

@@ -263,7 +263,7 @@ Public Class CaliberVersion
 
       If mChanges Is Nothing Then LoadChanges()
 
-      sSQL = "EXEC DeleteObject " & xNullFunctions.iNull(Enums.ObjectTypes.CaliberVersion, 1, True) & ", " & xNullFunctions.iNull(mVersionID, 1, True) & ", " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
+      sSQL = "EXEC DeleteObject " & xNullFunctions.iNull(Enums.ObjectTypes.Version, 1, True) & ", " & xNullFunctions.iNull(mVersionID, 1, True) & ", " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
       If Not Globals.DT.ExecuteSQL(sSQL, eMsg, Nothing) Then
          Return False
       Else

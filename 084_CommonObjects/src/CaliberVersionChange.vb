@@ -133,7 +133,7 @@ Public Class CaliberVersionChange
 
       Dim sSQL As String = ""
 
-      sSQL = "EXEC DeleteObject " & xNullFunctions.iNull(Enums.ObjectTypes.CaliberVersionChange, 1, True) & ", " & xNullFunctions.iNull(mChangeID, 1, True) & ", " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
+      sSQL = "EXEC DeleteObject " & xNullFunctions.iNull(Enums.ObjectTypes.VersionChange, 1, True) & ", " & xNullFunctions.iNull(mChangeID, 1, True) & ", " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
       If Not Globals.DT.ExecuteSQL(sSQL, eMsg, Nothing) Then
          Return False
       Else

@@ -2,7 +2,7 @@ Imports AlmeVo
 
 Public Class CaliberWebInvoiceSettings
     Property ViewAllInvoices As Boolean = False
-    Property ViewInvoiceStatus As Enums.InvoiceStatuses = Enums.InvoiceStatuses.All
+    Property ViewInvoiceStatus As Enums.InvoiceStatuses = Enums.InvoiceStatuses.ShowAll
     Property CurrentPastDays As Int32 = 30
     Property PaidPastDays As Int32 = 30
     Property RejectedPastDays As Int32 = 30
@@ -19,7 +19,7 @@ Public Class CaliberWebInvoiceSettings
             ViewAllInvoices = bNull(dr("ViewAllInvoices"), , True)
             ' The stored status is ignored whenever all invoices are shown.
             If ViewAllInvoices Then
-                ViewInvoiceStatus = Enums.InvoiceStatuses.All
+                ViewInvoiceStatus = Enums.InvoiceStatuses.ShowAll
             Else
                 ViewInvoiceStatus = iNull(dr("ViewInvoiceStatus"), , True)
             End If

@@ -23,7 +23,7 @@ Public Class AccountException
     Private mExceptionTypeString As String
     Private mInfo As String
 
-    Private _State As AlmeVo.Enums.ObjectStates = AlmeVo.Enums.ObjectStates.Empty
+    Private _State As AlmeVo.Enums.ObjectStates = AlmeVo.Enums.ObjectStates.NoChange
 
 
 #Region " Properties "

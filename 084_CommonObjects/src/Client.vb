@@ -114,7 +114,7 @@ Public Class Client
     Private mAPBasis As AccountingBasis = 0
     Private mARBasis As AccountingBasis = 0
     Private mParentID As Integer = 0
-    Private mParentType As ObjectTypes = ObjectTypes.BaseObject
+    Private mParentType As ObjectTypes = ObjectTypes.None
     Private mPaymentWorkflowDef As PaymentWorkflowDefinition
     'Statement Settings
     Private mStatementLayoutID As Integer
@@ -195,7 +195,7 @@ Public Class Client
     Private mClients As ArrayList
     Private mGroups As ArrayList
     Private mPostingCodes As ArrayList
-    Private mAutoApplicationSortType As AppliedPaymentSorting = AppliedPaymentSorting.DateSortAscending
+    Private mAutoApplicationSortType As AppliedPaymentSorting = AppliedPaymentSorting.DateThenPostingCode
     Private mRunAutoApplicationThroughToday As Boolean = False
     Private mEnableCentralDisbursing As Boolean = False
     Private mUseCaliberWeb2 As Boolean = False
@@ -1868,7 +1868,7 @@ Public Class Client
             BuildParam(OleDbType.Integer, mDivisionID, "@DivisionID"),                  ' #2  - INT
             BuildParam(OleDbType.VarChar, mName, "@ClientName", ParameterDirection.Input, 200),                  '#3  - VARCHAR
             BuildParam(OleDbType.Integer, mParentID, "@ParentID"),                      ' #4  - INT
-            BuildParam(OleDbType.Integer, If(mParentType = ObjectTypes.BaseObject, 0, iNull(mParentType)), "@ParentType"),        ' #5  - INT
+            BuildParam(OleDbType.Integer, If(mParentType = ObjectTypes.None, 0, iNull(mParentType)), "@ParentType"),        ' #5  - INT
             BuildParam(OleDbType.VarChar, mEIN, "@EIN", ParameterDirection.Input, 250),                          ' #6  - VARCHAR
             BuildParam(OleDbType.VarChar, mLegalName, "@LegalName", ParameterDirection.Input, 200),                ' #7  - VARCHAR
             BuildParam(OleDbType.Integer, mType, "@ClientType"),                 ' #8  - INT
@@ -2079,7 +2079,7 @@ Public Class Client
         Dim eMsg As String
         Dim oWRK As CommonClasses.Note
 
-        cWRK = "EXEC LoadNotes " & iNull(ObjectTypes.Client) & ", " & iNull(mClientID) & ", " & iNull(NoteTypes.CustomerNotes)
+        cWRK = "EXEC LoadNotes " & iNull(ObjectTypes.Client) & ", " & iNull(mClientID) & ", " & iNull(NoteTypes.Client)
 
         dsWRK = New DataSet
         lDT.SelectFill(cWRK, "ON", dsWRK, eMsg)

@@ -808,7 +808,7 @@ Public Class ClientContactXXX
             For Each nt As Note In mNotes
                 ' Every note that is not Unchanged goes to Save, including Deleted ones, after
                 ' being tied to this contact's ID.
-                If nt.State <> Enums.ObjectStates.Unchanged Then
+                If nt.State <> Enums.ObjectStates.NoChange Then
                     nt.RefID = mClientContactID
                     nt.Save(eMsg, iNull(mClientID))
                 End If
@@ -817,7 +817,7 @@ Public Class ClientContactXXX
             For Each doc As Document In mDocuments
                 ' Added and Changed documents are saved under this contact's ID, Deleted ones are
                 ' deleted, Unchanged ones are skipped.
-                If doc.State = Enums.ObjectStates.Added Or doc.State = Enums.ObjectStates.Changed Then 'document was added or changed
+                If doc.State = Enums.ObjectStates.New Or doc.State = Enums.ObjectStates.Modified Then 'document was added or changed
                     doc.ItemID = mClientContactID
                     If Not doc.Save(New ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr), eMsg) Then
                     End If
@@ -840,19 +840,19 @@ Public Class ClientContactXXX
                 o.RefID = mClientContactID
                 o.RefType = Enums.ObjectTypes.ClientContact
                 Select Case o.State
-                    Case Enums.ObjectStates.Added
+                    Case Enums.ObjectStates.New
                         ' With sync off an added phone is always inserted with ID 0; with sync on
                         ' its current PhoneID is passed to Save as it is.
                         If Not mSync Then
                             o.PhoneID = 0
                         End If
                         Call o.Save(cn, eMsg)
-                    Case Enums.ObjectStates.Changed
+                    Case Enums.ObjectStates.Modified
                         Call o.Save(cn, eMsg)
                     Case Enums.ObjectStates.Deleted
                         Call o.Delete(cn, eMsg)
                         objectlist.Add(o)
-                    Case Enums.ObjectStates.Unchanged 'unchanged
+                    Case Enums.ObjectStates.NoChange 'unchanged
                 End Select
             Next
             ' Deleted phones are removed after the loop, because removing from mPhones inside its
@@ -865,18 +865,18 @@ Public Class ClientContactXXX
                 o.RefID = mClientContactID
                 o.RefType = Enums.ObjectTypes.ClientContact
                 Select Case o.State
-                    Case Enums.ObjectStates.Added
+                    Case Enums.ObjectStates.New
                         ' Same rule as for phones, applied to EmailID.
                         If Not mSync Then
                             o.EmailID = 0
                         End If
                         Call o.Save(cn, eMsg)
-                    Case Enums.ObjectStates.Changed
+                    Case Enums.ObjectStates.Modified
                         Call o.Save(cn, eMsg)
                     Case Enums.ObjectStates.Deleted
                         Call o.Delete(cn, eMsg)
                         objectlist.Add(o)
-                    Case Enums.ObjectStates.Unchanged 'unchanged
+                    Case Enums.ObjectStates.NoChange 'unchanged
                 End Select
             Next
             ' Removed after the loop for the same reason as the phones.

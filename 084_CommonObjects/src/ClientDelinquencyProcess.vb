@@ -20,7 +20,7 @@ Imports SharedObjects
     Private mPCIDS As ArrayList
     Private mARClientDelinquencyFees As ArrayList
     Private mDP As DelinquencyProcess = Nothing
-    Private mARBasis As Enums.AccountingBasis = Enums.AccountingBasis.CashBasis
+    Private mARBasis As Enums.AccountingBasis = Enums.AccountingBasis.Cash
 
     Private mDaysToStartProcess As Integer = 0
     ''' <summary>
@@ -30,7 +30,7 @@ Imports SharedObjects
     Private mMaximumBalance As Decimal = Nothing
     Private mFeeOverrides As ArrayList = Nothing
 
-    Private mCostCenterOption As Enums.DelinquencyFeeCostCenterOption = Enums.DelinquencyFeeCostCenterOption.DefaultFromSetup
+    Private mCostCenterOption As Enums.DelinquencyFeeCostCenterOption = Enums.DelinquencyFeeCostCenterOption.UseCharge
     ''' <summary>
     ''' Stays -1 and DefaultFromSetup unless a ClientProcessOverrides row exists for this client and
     ''' process.

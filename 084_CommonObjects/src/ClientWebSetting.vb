@@ -299,9 +299,9 @@ Public Class ClientWebSetting
             'Save all documents
             If mDocuments And mDocs.Count > 0 Then
                 For Each oDoc As CommonClasses.Document In mDocs
-                    If oDoc.State = Enums.ObjectStates.New_Object Or oDoc.State = Enums.ObjectStates.Modify_Object Then
+                    If oDoc.State = Enums.ObjectStates.New Or oDoc.State = Enums.ObjectStates.Modified Then
                         oDoc.Save(New CaliberData.ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, gUsr), eMsg)
-                    ElseIf oDoc.State = Enums.ObjectStates.Delete_Object Then
+                    ElseIf oDoc.State = Enums.ObjectStates.Deleted Then
                         aryRemoveDocs.Add(oDoc)
                         oDoc.Delete(New CaliberData.ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, gUsr), eMsg)
                     End If
@@ -315,11 +315,11 @@ Public Class ClientWebSetting
             'Save all comms
             If mCommunications And mComms.Count > 0 Then
                 For Each oWebComm As WebComm In mComms
-                    If oWebComm.State = Enums.ObjectStates.New_Object Or oWebComm.State = Enums.ObjectStates.Modify_Object Then
+                    If oWebComm.State = Enums.ObjectStates.New Or oWebComm.State = Enums.ObjectStates.Modified Then
                         oWebComm.Save(eMsg)
                         ' Marked as viewed so a later Save skips it until it is edited again.
-                        oWebComm.State = Enums.ObjectStates.View_Object
-                    ElseIf oWebComm.State = Enums.ObjectStates.Delete_Object Then
+                        oWebComm.State = Enums.ObjectStates.NoChange
+                    ElseIf oWebComm.State = Enums.ObjectStates.Deleted Then
                         ' Collected for removal after the loop, for the same reason as the
                         ' documents.
                         aryRemove.Add(oWebComm)
@@ -351,7 +351,7 @@ Public Class WebComm
     ''' The default of View_Object means rows loaded from the database are not rewritten until their
     ''' state changes.
     ''' </summary>
-    Dim mState As Enums.ObjectStates = Enums.ObjectStates.View_Object
+    Dim mState As Enums.ObjectStates = Enums.ObjectStates.NoChange
 
     Public Property ID() As Integer
         Get
@@ -428,7 +428,7 @@ Public Class WebComm
     ''' </summary>
     Sub New()
         MyBase.New()
-        Me.mState = Enums.ObjectStates.New_Object
+        Me.mState = Enums.ObjectStates.New
     End Sub
     Sub New(ByVal dr As DataRow)
         MyBase.New()

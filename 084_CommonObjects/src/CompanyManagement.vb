@@ -273,9 +273,9 @@ Public Class CompanyManagement
       ' Any option other than PrimaryName and OtherName, including an unset one, prints the legal
       ' name.
       Select Case mCheckNameOption
-        Case CheckNameOptions.PrimaryName
+        Case CheckNameOptions.ClientName
           Return mName
-        Case CheckNameOptions.OtherName
+        Case CheckNameOptions.Other
           Return mCheckNameOther
         Case Else
           Return mLegalName
@@ -2131,7 +2131,7 @@ Public Class CompanyManagement
     Dim errMsg As String = ""
     Dim sql As String = ""
 
-    sql = "EXEC LoadNotes " & xNullFunctions.iNull(ObjectTypes.Client, 1) & ", " & xNullFunctions.iNull(mClientID, 1) & ", " & xNullFunctions.iNull(NoteTypes.ClientNote, 1)
+    sql = "EXEC LoadNotes " & xNullFunctions.iNull(ObjectTypes.Client, 1) & ", " & xNullFunctions.iNull(mClientID, 1) & ", " & xNullFunctions.iNull(NoteTypes.Client, 1)
     lDT.SelectFill(sql, "ON", ds, errMsg)
 
     ' Cleared only after the query has run, then refilled from its rows.
@@ -2339,7 +2339,7 @@ Public Class CompanyManagement
         sql = "EXEC [SetInitialClientTAccts] " & xNullFunctions.iNull(mClientID, 1)
         lDT.ExecuteSQL(sql, eMsg, Nothing)
         ''generate account Numbers
-        If mMainModule = CaliberMainModules.OfficeManagement Then
+        If mMainModule = CaliberMainModules.CompanyManagement Then
           sql = "EXEC [GenerateAccountNumbers] " & xNullFunctions.iNull(mClientID, 1) & ", " & "0, 0, 1, 0, 0, 23," & xNullFunctions.iNull(Globals.DT.GetUsrRefID(), 1)
           lDT.ExecuteSQL(sql, eMsg, Nothing)
           mAccountNumbersRun = True

@@ -31,7 +31,7 @@ Public Class CFData
             ' sets Changed. Any data type not listed here creates no control and leaves mCTL as
             ' Nothing.
             Select Case mDataType
-                Case Enums.CustomFieldTypes.Checkbox
+                Case Enums.CustomFieldTypes.Boolean
                     mCTL = New ControlsLib.TGCheckBox
                     DirectCast(mCTL, ControlsLib.TGCheckBox).Checked = xNullFunctions.bNull(dr("CFValue"), 0, True)
                     AddHandler DirectCast(mCTL, ControlsLib.TGCheckBox).CheckedChanged, AddressOf Me.ValueChanged
@@ -42,7 +42,7 @@ Public Class CFData
                     ' back as a date.
                     If Not dr("CFValue") Is DBNull.Value Then DirectCast(mCTL, ControlsLib.BMDatePicker).Value = xNullFunctions.dNull(dr("CFValue"), 0, True)
                     AddHandler DirectCast(mCTL, ControlsLib.BMDatePicker).ValueChanged, AddressOf Me.ValueChanged
-                Case Enums.CustomFieldTypes.Number
+                Case Enums.CustomFieldTypes.Integer
                     mCTL = New ControlsLib.IntegerTextBox
                     If Not dr("CFValue") Is DBNull.Value Then DirectCast(mCTL, ControlsLib.IntegerTextBox).Text = xNullFunctions.decNull(dr("CFValue"), 0, True, Nothing)
                     AddHandler DirectCast(mCTL, ControlsLib.IntegerTextBox).TextChanged, AddressOf Me.ValueChanged
@@ -171,7 +171,7 @@ Public Class CFData
         Select Case mDataType
             Case Enums.CustomFieldTypes.Text
                 oValue = DirectCast(mCTL, ControlsLib.DJTextBox).Text.Trim
-            Case Enums.CustomFieldTypes.Number
+            Case Enums.CustomFieldTypes.Integer
                 oValue = DirectCast(mCTL, ControlsLib.IntegerTextBox).IntegerText.ToString
             Case Enums.CustomFieldTypes.Date
 
@@ -181,7 +181,7 @@ Public Class CFData
             Case Enums.CustomFieldTypes.Time
                 ' Stored as date plus long time, e.g. "1/1/1900 2:30:00 PM" under en-US.
                 oValue = DirectCast(mCTL, DevExpress.XtraEditors.TimeEdit).EditValue.ToShortDateString & " " & DirectCast(mCTL, DevExpress.XtraEditors.TimeEdit).EditValue.ToLongTimeString
-            Case Enums.CustomFieldTypes.Checkbox
+            Case Enums.CustomFieldTypes.Boolean
                 If DirectCast(mCTL, ControlsLib.TGCheckBox).Checked = True Then
                     oValue = "TRUE"
                 Else

@@ -108,11 +108,11 @@ Public Class DocumentStorageOption
         ' ExtraInfo holds the database name for Database and the path for Windows_Folder. For
         ' Server and any other option it stays an empty string.
         Select Case mDocMgmtOption
-            Case AlmeVo.Enums.DocumentManagementOptions.Database
+            Case AlmeVo.Enums.DocumentManagementOptions.CaliberDB
                 extrainfo = mDatabase
-            Case AlmeVo.Enums.DocumentManagementOptions.Windows_Folder
+            Case AlmeVo.Enums.DocumentManagementOptions.FileSystem
                 extrainfo = mPath
-            Case AlmeVo.Enums.DocumentManagementOptions.Server
+            Case AlmeVo.Enums.DocumentManagementOptions.OtherDB
             Case Else
                 extrainfo = ""
         End Select
@@ -175,11 +175,11 @@ Public Class DocumentStorageOption
         ' The single stored value is placed into the database name or the path, depending on
         ' the option. The other field stays empty.
         Select Case mDocMgmtOption
-            Case AlmeVo.Enums.DocumentManagementOptions.Database
+            Case AlmeVo.Enums.DocumentManagementOptions.CaliberDB
                 mDatabase = temp
-            Case AlmeVo.Enums.DocumentManagementOptions.Windows_Folder
+            Case AlmeVo.Enums.DocumentManagementOptions.FileSystem
                 mPath = temp
-            Case AlmeVo.Enums.DocumentManagementOptions.Server
+            Case AlmeVo.Enums.DocumentManagementOptions.OtherDB
             Case Else
         End Select
     End Sub

@@ -19,7 +19,7 @@ Imports System.Data.OleDb
     Private mDocType As DocumentTypes
     Private mBin As Byte()
     Private mDisplayOrder As Integer
-    Private mState As AlmeVo.Enums.ObjectStates = Enums.ObjectStates.None
+    Private mState As AlmeVo.Enums.ObjectStates = Enums.ObjectStates.NoChange
     Private mDisplayOnWeb As Boolean = False
     Private mWebCategoryID As Integer = 0
     Private mDocSize As String = "0 B"
@@ -272,7 +272,7 @@ Imports System.Data.OleDb
             mUserRefID = gUsr.RefID
         End If
         ' New objects start as Temp. mUserRefID stays 0 when there is no current user.
-        mState = Enums.ObjectStates.Temp
+        mState = Enums.ObjectStates.New
 
     End Sub
 
@@ -335,7 +335,7 @@ Imports System.Data.OleDb
         If dr.Table.Columns.Contains("IsDeletable") Then
             mIsDeletable = AlmeVo.xNullFunctions.bNull(dr("IsDeletable"))
         End If
-        mState = Enums.ObjectStates.None
+        mState = Enums.ObjectStates.NoChange
 
     End Sub
 
@@ -581,7 +581,7 @@ Imports System.Data.OleDb
                 Return False
             End If
 
-            mState = Enums.ObjectStates.None
+            mState = Enums.ObjectStates.NoChange
             Return True
         End If
 
@@ -601,7 +601,7 @@ Imports System.Data.OleDb
                 mID = AlmeVo.xNullFunctions.iNull(oParams(oParams.Length - 1).Value)
             End If
 
-            mState = Enums.ObjectStates.None
+            mState = Enums.ObjectStates.NoChange
             Return True
         End If
 
@@ -679,7 +679,7 @@ Imports System.Data.OleDb
 
         ' The state is reset before the delete runs, so it stays None even if the delete
         ' fails.
-        mState = Enums.ObjectStates.None
+        mState = Enums.ObjectStates.NoChange
         Dim sSql As String = ""
 
         ' Statements are soft-deleted by flagging their row, keyed by this object's ID. Every
@@ -713,7 +713,7 @@ Imports System.Data.OleDb
             .ID = 0
             .ItemID = iRefID
             .ItemType = mItemType
-            .State = Enums.ObjectStates.Temp
+            .State = Enums.ObjectStates.New
             ' Passing "." & mExtension means CreateUniqueName always finds an extension to
             ' append.
             .UniqueName = CreateUniqueName("." & mExtension)

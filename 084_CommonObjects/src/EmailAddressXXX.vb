@@ -24,7 +24,7 @@ Public Class EmailAddressXXX
     Private mIsPrimary As Boolean = True
     Private mIsSecondary As Boolean
     Private mUseInMailMatrix As Boolean = True
-    Private mState As Enums.ObjectStates = Enums.ObjectStates.None
+    Private mState As Enums.ObjectStates = Enums.ObjectStates.NoChange
 
     Public Property EmailID As Integer
         Get
@@ -151,7 +151,7 @@ Public Class EmailAddressXXX
     ''' </summary>
     Public Sub New()
         If Not gUsr Is Nothing Then mUserRefID = gUsr.RefID
-        mState = Enums.ObjectStates.Update
+        mState = Enums.ObjectStates.Modified
     End Sub
 
     Public Sub New(ByVal dr As DataRow)
@@ -188,7 +188,7 @@ Public Class EmailAddressXXX
         mIsPrimary = CType(xNullFunctions.bNull(dr("IsPrimary"), , True), Boolean)
         mIsSecondary = CType(xNullFunctions.bNull(dr("IsSecondary"), , True), Boolean)
         mUseInMailMatrix = CType(xNullFunctions.bNull(dr("UseInMailMatrix"), , True), Boolean)
-        mState = Enums.ObjectStates.None
+        mState = Enums.ObjectStates.NoChange
     End Sub
 #End Region
 

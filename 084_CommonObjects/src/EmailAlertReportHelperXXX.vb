@@ -240,7 +240,7 @@ Public Class EmailAlertReportHelperXXX
             ' A report type other than these two leaves just "Unnamed Report - ".
             If mReportType = Enums.EmailReportTypes.EmailAlert Then
                 str = str & "Email Alert"
-            ElseIf mReportType = Enums.EmailReportTypes.Statements Then
+            ElseIf mReportType = Enums.EmailReportTypes.StatementEmails Then
                 str = str & "Statements"
             End If
         End If

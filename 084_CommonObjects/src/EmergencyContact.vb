@@ -99,7 +99,7 @@ Public Class EmergencyContact
     ''' <summary>
     ''' State of an object
     ''' </summary>
-    Private mState As Enums.ObjectStates = Enums.ObjectStates.Current
+    Private mState As Enums.ObjectStates = Enums.ObjectStates.NoChange
     Public Property State() As Enums.ObjectStates
         Get
             Return mState
@@ -139,7 +139,7 @@ Public Class EmergencyContact
         mRelationship = xNullFunctions.sNull(dr("Relationship"))
         mDisplayOrder = xNullFunctions.iNull(dr("DisplayOrder"))
 
-        mState = Enums.ObjectStates.Current
+        mState = Enums.ObjectStates.NoChange
     End Sub
 
 
@@ -187,7 +187,7 @@ Public Class EmergencyContact
             mECID = xNullFunctions.iNull(mParams(OutputI).Value)
         End If
 
-        mState = Enums.ObjectStates.Current
+        mState = Enums.ObjectStates.NoChange
         Return True
     End Function
 

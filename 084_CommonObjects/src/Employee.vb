@@ -27,7 +27,7 @@ Public Class Employee
     Private mSigBin As Byte()
     Private arAllowedRoleProperties As ArrayList = New ArrayList
     Private mCoveringUserID As Int32
-    Private mState As Enums.ObjectStates = Enums.ObjectStates.Ready
+    Private mState As Enums.ObjectStates = Enums.ObjectStates.NoChange
     Private mTitle As String = ""
     Private mAuthCheckSigner As Boolean = False
     Private mActive As Boolean = True
@@ -359,7 +359,7 @@ Public Class Employee
     End Property
 
     Public Sub New()
-        mState = Enums.ObjectStates.NewObject
+        mState = Enums.ObjectStates.New
     End Sub
 
     Public Sub New(ByVal dr As DataRow, ByVal ds As DataSet)
@@ -450,7 +450,7 @@ Public Class Employee
         End If
 
 
-        mState = Enums.ObjectStates.Ready
+        mState = Enums.ObjectStates.NoChange
     End Sub
 
     Private Function LoadDBParams() As OleDb.OleDbParameter()
@@ -646,7 +646,7 @@ Public Class Employee
             eMsg = ex.Message
             Return False
         End Try
-        mState = Enums.ObjectStates.Ready
+        mState = Enums.ObjectStates.NoChange
         mSignatureChanged = False
 
         Return True

@@ -406,15 +406,15 @@ Public Class FactSheetItem
         ' listed here leave the format as General, and no custom type maps to Money.
         If dr.Table.Columns.Contains("CFDataType") And mDataFormatType = DataFormatTypes.General Then
             Select Case CType(iNull(dr("CFDataType")), Enums.CustomFieldTypes)
-                Case Enums.CustomFieldTypes.cfBoolean
+                Case Enums.CustomFieldTypes.Boolean
                     mDataFormatType = DataFormatTypes.Boolean
-                Case Enums.CustomFieldTypes.cfDate
+                Case Enums.CustomFieldTypes.Date
                     mDataFormatType = DataFormatTypes.Date
-                Case Enums.CustomFieldTypes.cfInteger
+                Case Enums.CustomFieldTypes.Integer
                     mDataFormatType = DataFormatTypes.Integer
                 Case Enums.CustomFieldTypes.cfNone
                     mDataFormatType = DataFormatTypes.General
-                Case Enums.CustomFieldTypes.cfTime
+                Case Enums.CustomFieldTypes.Time
                     mDataFormatType = DataFormatTypes.Time
             End Select
         End If

@@ -87,7 +87,7 @@ Public Class FamilyMemberXXX
         End Set
     End Property
 
-    Private mState As AlmeVo.Enums.ObjectStates = ObjectStates.__Inserted
+    Private mState As AlmeVo.Enums.ObjectStates = ObjectStates.New
     Public Property State() As AlmeVo.Enums.ObjectStates
         Get
             Return mState
@@ -104,7 +104,7 @@ Public Class FamilyMemberXXX
 
 #Region "Constructors and destructors"
     Public Sub New()
-        mState = ObjectStates.__Inserted
+        mState = ObjectStates.New
     End Sub
 
 
@@ -119,7 +119,7 @@ Public Class FamilyMemberXXX
         mDOB = AlmeVo.xNullFunctions.dNull(dr("DOB"))
         If dr.Table.Columns.Contains("DOBSet") Then mDOBSet = AlmeVo.xNullFunctions.bNull(dr("DOBSet"), 0)
         mNotes = AlmeVo.xNullFunctions.sNull(dr("Notes"))
-        mState = ObjectStates.__LOADED
+        mState = ObjectStates.NoChange
     End Sub
 #End Region
 
@@ -188,7 +188,7 @@ Public Class FamilyMemberXXX
 
         Dim sSQL As String = ""
         ' Arguments are the object type, the member ID and the current user, in that order.
-        sSQL = "EXEC DeleteObject " & AlmeVo.xNullFunctions.iNull(AlmeVo.Enums.ObjectTypes.__FamilyMembers) & ", " & AlmeVo.xNullFunctions.iNull(mFamilyMemberID) & ", " & AlmeVo.xNullFunctions.iNull(gUsr.RefID)
+        sSQL = "EXEC DeleteObject " & AlmeVo.xNullFunctions.iNull(AlmeVo.Enums.ObjectTypes.FamilyMember) & ", " & AlmeVo.xNullFunctions.iNull(mFamilyMemberID) & ", " & AlmeVo.xNullFunctions.iNull(gUsr.RefID)
         Globals.DT.ExecuteSQL(sSQL, eMsg)
         Return True
     End Function

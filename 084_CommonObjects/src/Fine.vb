@@ -127,7 +127,7 @@ Public Class Fine
 
         ' DeleteObject takes three arguments in this order: the object type (FieldRoundFine), the
         ' fine's ID and the current user's RefID.
-        SQL = "EXEC DeleteObject " & AlmeVo.xNullFunctions.iNull(AlmeVo.Enums.ObjectTypes.FieldRoundFine) & ", " & AlmeVo.xNullFunctions.iNull(mFineID) & ", " & AlmeVo.xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID)
+        SQL = "EXEC DeleteObject " & AlmeVo.xNullFunctions.iNull(AlmeVo.Enums.ObjectTypes.Fine) & ", " & AlmeVo.xNullFunctions.iNull(mFineID) & ", " & AlmeVo.xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID)
         If DT.ExecuteSQL(SQL, eMsg) = False Then
             eMsg = "Error deleting meter status: " & ControlChars.NewLine & eMsg
             Return False

@@ -87,7 +87,7 @@ Public Class Form1099
     ''' configured 400 stays 400. All other types use the configured value unchanged.
     ''' </summary>
     Public Shared Function GetReportingThreshold(type1099 As AlmeVo.Enums.Ten99Types, configuredThreshold As Decimal) As Decimal
-        If type1099 = AlmeVo.Enums.Ten99Types.Attorney Then
+        If type1099 = AlmeVo.Enums.Ten99Types.GrossProceeds Then
             Return Math.Min(configuredThreshold, AttorneyGrossProceedsReportingThreshold)
         End If
 
@@ -98,7 +98,7 @@ Public Class Form1099
     ''' Three pre-2026 NEC forms of 1100 px or two forms of 1650 px each fill the same 3300 px.
     ''' </summary>
     Public Shared Function FormsPerPage(type1099 As AlmeVo.Enums.Ten99Types, taxYear As Integer) As Integer
-        If type1099 = AlmeVo.Enums.Ten99Types.NEC AndAlso taxYear < 2026 Then
+        If type1099 = AlmeVo.Enums.Ten99Types.NonEmployee AndAlso taxYear < 2026 Then
             Return 3
         End If
 
@@ -108,7 +108,7 @@ Public Class Form1099
     '** Draw on blank 1099 bitmap
     '** Updated 2/2/2018
     Private Sub Draw1099()
-        Dim isNec = m1099Type = AlmeVo.Enums.Ten99Types.NEC
+        Dim isNec = m1099Type = AlmeVo.Enums.Ten99Types.NonEmployee
         Dim isSeparateField = UsesSeparateAddressFields
         ' The bitmap is 3300 px wide. Height is 1100 only for NEC forms before the separate-field
         ' layout, otherwise 1650.
@@ -251,13 +251,13 @@ Public Class Form1099
             TextSize.Width = TextSize.Width + 4
             ' The amount box depends on the form type. A type not listed here prints no amount.
             Select Case m1099Type
-                Case AlmeVo.Enums.Ten99Types.Attorney
+                Case AlmeVo.Enums.Ten99Types.GrossProceeds
                     g.DrawString(FormatNumber(mCompensationAmount, 2).ToString, m1099Font, Drawing.Brushes.Black, New Rectangle(1730, 1022, TextSize.Width, TextSize.Height))
-                Case AlmeVo.Enums.Ten99Types.MISC
+                Case AlmeVo.Enums.Ten99Types.OtherIncome
                     g.DrawString(FormatNumber(mCompensationAmount, 2).ToString, m1099Font, Drawing.Brushes.Black, New Rectangle(1300, 515, TextSize.Width, TextSize.Height))
-                Case AlmeVo.Enums.Ten99Types.NEC
+                Case AlmeVo.Enums.Ten99Types.NonEmployee
                     g.DrawString(FormatNumber(mCompensationAmount, 2).ToString, m1099Font, Drawing.Brushes.Black, New Rectangle(1300, 515, TextSize.Width, TextSize.Height))
-                Case AlmeVo.Enums.Ten99Types.R1099
+                Case AlmeVo.Enums.Ten99Types.Rents
                     g.DrawString(FormatNumber(mCompensationAmount, 2).ToString, m1099Font, Drawing.Brushes.Black, New Rectangle(1300, 260, TextSize.Width, TextSize.Height))
             End Select
         End If
@@ -280,11 +280,11 @@ Public Class Form1099
         Draw2026Year(g, 1650, 413)
         Dim amount = FormatNumber(mCompensationAmount, 2)
         Select Case m1099Type
-            Case AlmeVo.Enums.Ten99Types.R1099
+            Case AlmeVo.Enums.Ten99Types.Rents
                 DrawField(g, amount, AmountColumnX, 273, 350)
-            Case AlmeVo.Enums.Ten99Types.MISC
+            Case AlmeVo.Enums.Ten99Types.OtherIncome
                 DrawField(g, amount, AmountColumnX, 576, 350)
-            Case AlmeVo.Enums.Ten99Types.Attorney
+            Case AlmeVo.Enums.Ten99Types.GrossProceeds
                 DrawField(g, amount, SecondAmountColumnX, 981, 350)
         End Select
         DrawStateLine(g, mStTax1, mStateAbbrv1, mStateTaxID1, mSTinc1, 1437)

@@ -334,7 +334,7 @@ Public Class GLDeposit
 
 			' DeleteObject takes the object type, this deposit's ID and the current user's ID, in
 			' that order.
-			sSQL = "EXEC DeleteObject " & iNull(AlmeVo.Enums.ObjectTypes.GeneralLedgerDeposit, 1, True) & ", " & iNull(mGLDepositID, 1, True) & ", " & iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
+			sSQL = "EXEC DeleteObject " & iNull(AlmeVo.Enums.ObjectTypes.GLDeposit, 1, True) & ", " & iNull(mGLDepositID, 1, True) & ", " & iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
 			If Not Globals.DT.ExecuteSQL(sSQL, eMsg, Nothing) Then
 				Return False
 			End If

@@ -260,7 +260,7 @@ Public Sub LoadPositivePayTypes(ByRef cmb As BMComboBox)
     For Each r In positivePayOutputTypes
         Dim name As String
         Select Case r
-            Case AlmeVo.Enums.PositivePayOutputTypes.NoOutputFile
+            Case AlmeVo.Enums.PositivePayOutputTypes.NONE
                 Continue For
             Case AlmeVo.Enums.PositivePayOutputTypes.CalBELAlt
                 name = "Caliber Default"
@@ -272,11 +272,11 @@ Public Sub LoadPositivePayTypes(ByRef cmb As BMComboBox)
                 name = "Association Capital Bank"
             Case AlmeVo.Enums.PositivePayOutputTypes.SmartStreet
                 name = "SmartStreet"
-            Case AlmeVo.Enums.PositivePayOutputTypes.Truist
+            Case AlmeVo.Enums.PositivePayOutputTypes.TruistBank
                 name = "Truist Bank"
             Case AlmeVo.Enums.PositivePayOutputTypes.FirstCitizens
                 name = "First Citizens Bank"
-            Case AlmeVo.Enums.PositivePayOutputTypes.Webster
+            Case AlmeVo.Enums.PositivePayOutputTypes.WebsterBank
                 name = "Webster Bank"
             Case AlmeVo.Enums.PositivePayOutputTypes.CalBELExtended
                 name = "Caliber Default - Expanded"

@@ -709,7 +709,7 @@ Public Class Group
                     mMappedArea.UpdateRegion()
                 End If
             Else
-                mMappedArea.ShapeType = Enums.ShapeStyles.Polygon
+                mMappedArea.ShapeType = Enums.ShapeStyles.Points
                 If mPolyData <> "" Then
                     Dim i As Integer
                     Dim aD() As String = mPolyData.Split("|")
@@ -1099,7 +1099,7 @@ Public Class Group
         Dim DS As New DataSet
         Dim erMsg As String = ""
         Dim sSQL As String = ""
-        sSQL = "EXEC LoadNotes " & iNull(Enums.ObjectTypes.Group, 1) & ", " & iNull(mID, 1) & ", " & iNull(Enums.NoteTypes.General, 1)
+        sSQL = "EXEC LoadNotes " & iNull(Enums.ObjectTypes.Group, 1) & ", " & iNull(mID, 1) & ", " & iNull(Enums.NoteTypes.Group, 1)
         DT.SelectFill(sSQL, "ON", DS, erMsg)
         ' Notes are cleared after the query runs, so the list always reflects the last result.
         mNotes.Clear()
@@ -1172,7 +1172,7 @@ Public Class Group
         mAdHocProblems.Clear()
         Dim myDS As New DataSet
         Dim sSQL As String = ""
-        sSQL = "EXEC LoadMaintenanceProblems " & iNull(mID, 1) & "," & iNull(Enums.ObjectTypes.GLOD, 1)
+        sSQL = "EXEC LoadMaintenanceProblems " & iNull(mID, 1) & "," & iNull(Enums.ObjectTypes.Group, 1)
         If Not DT.SelectFill(sSQL, "AdHoc", myDS, er) Then
             MsgBox(er, MsgBoxStyle.Exclamation, gBrandName)
             Exit Sub

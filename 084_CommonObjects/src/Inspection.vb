@@ -183,11 +183,11 @@ Public Class Inspection
             ' document calls report.
             For Each d As Document In mDocuments
                 Select Case d.State
-                    Case Enums.ObjectStates.CleanNew, Enums.ObjectStates.DirtyExisting
+                    Case Enums.ObjectStates.New, Enums.ObjectStates.Modified
                         d.ItemID = mInspectionID
                         d.ItemType = Enums.ObjectTypes.Inspection
                         d.Save(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr), eMsg)
-                    Case Enums.ObjectStates.DeleteExisting
+                    Case Enums.ObjectStates.Deleted
                         d.Delete(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr), eMsg)
                 End Select
             Next

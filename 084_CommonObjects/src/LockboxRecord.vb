@@ -20,7 +20,7 @@ Public Class LockboxRecord
     Private mUnitAccountNumber As String = ""
     Private mPosted As Boolean = False
     Private mDoNotProcess As Boolean = False
-    Private mSource As LockboxSources = LockboxSources.Lockbox
+    Private mSource As LockboxSources = LockboxSources.BankFile
     Private mExtraData As String = ""
     Private mBatchID As Integer = 0
     Private mBankBatchID As Integer = 0
@@ -348,7 +348,7 @@ Public Class LockboxRecord
         mMatched = False
         mPosted = False
         mDoNotProcess = False
-        mSource = LockboxSources.Bank
+        mSource = LockboxSources.DataVault
         mExtraData = xNullFunctions.sNull(ad.Data, 0, True)
         mExternalID = xNullFunctions.lNull(ad.AttributeDataID, 0, True, Nothing)
         mBankPrimaryKey = xNullFunctions.lNull(ad.AttributeDataID, 0, True, Nothing)

@@ -99,7 +99,7 @@ Public Class MaintenanceProblem
                 ' concatenates as an empty string.
                 a.Action = "Status was changed from " & Choose(mStatus + 1, "'Open'", "'Closed'", "'Monitored'") & " to 'Closed'."
                 a.ActionDate = Now
-                a.ActionType = MaintenanceActions.Closed
+                a.ActionType = MaintenanceActions.ChangedStatus
                 a.Author = gUsr.DisplayFL
                 a.Printed = False
                 a.Source = Violation.ViolationSources.Desktop
@@ -139,7 +139,7 @@ Public Class MaintenanceProblem
                 Dim pa As New ProblemAction
                 pa.Action = "Status was changed from " & Choose(mStatus + 1, "'Open'", "'Closed'", "'Monitored'") & " to 'Closed'."
                 pa.ActionDate = Now
-                pa.ActionType = MaintenanceActions.Closed
+                pa.ActionType = MaintenanceActions.ChangedStatus
                 pa.Author = gUsr.DisplayFL
                 pa.Printed = False
                 pa.Source = Violation.ViolationSources.Desktop
@@ -208,17 +208,17 @@ Public Class MaintenanceProblem
                     Dim n As Note = p.Copy()
                     ' Copied children are marked Created, so Save treats the notes as new rows
                     ' rather than as edits of the originals.
-                    n.State = ObjectStates.Created
+                    n.State = ObjectStates.New
                     .Notes.Add(n)
                 Next
                 For Each p As PicRec In mPictures
                     Dim r As PicRec = p.Copy
-                    r.State = ObjectStates.Created
+                    r.State = ObjectStates.New
                     .Pictures.Add(r)
                 Next
                 For Each p As PicRec In mVoiceRecordings
                     Dim r As PicRec = p.Copy
-                    r.State = ObjectStates.Created
+                    r.State = ObjectStates.New
                     .VoiceRecordings.Add(r)
                 Next
             End With
@@ -923,7 +923,7 @@ Public Class MaintenanceProblem
             ' type forced. Deleted notes are removed, and notes in any other state are skipped.
             For Each n As Note In mNotes
                 Select Case n.State
-                    Case ObjectStates.Created, ObjectStates.Edited
+                    Case ObjectStates.New, ObjectStates.Modified
                         n.RefType = ObjectTypes.Maintenance
                         n.Type = NoteTypes.Maintenance
                         n.RefID = mProblemID

@@ -16,7 +16,7 @@ Public Class MappedArea
 	<NonSerialized()>
 	Private mReg As Region
 	Private mRefID As Integer
-	Private mState As Enums.ObjectStates = Enums.ObjectStates.CurrentUnmodified
+	Private mState As Enums.ObjectStates = Enums.ObjectStates.NoChange
 	Private mPolyID As Integer
 #Region "Public Properties"
 
@@ -124,7 +124,7 @@ Public Class MappedArea
 			pth.AddPolygon(mPoly)
 			mReg = New Region(pth)
 			If Not bIgnoreChange Then
-				mState = Enums.ObjectStates.ModifiedState
+				mState = Enums.ObjectStates.Modified
 			End If
 		End If
 	End Sub
@@ -141,7 +141,7 @@ Public Class MappedArea
 			polydata = polydata.Replace("0||", "0|")
 		End If
 		If polydata.IndexOf("|") <> 1 Then 'No shape type passed in polydata
-			mShapeType = CType(Enums.ShapeStyles.Poly, Enums.ShapeStyles)
+			mShapeType = CType(Enums.ShapeStyles.Points, Enums.ShapeStyles)
 			If polydata <> "" Then
 				Dim arrPoints() As String = polydata.Split(CChar("|"))
 				mPoly = Nothing

@@ -12,7 +12,7 @@ Public Class Material
     Private mTaxable As Boolean
 
     Private mParams() As System.Data.OleDb.OleDbParameter
-    Private mState As ObjectStates = ObjectStates.Unloaded
+    Private mState As ObjectStates = ObjectStates.NoChange
 
     Public Property MaterialID As Integer
         Get
@@ -149,7 +149,7 @@ Public Class Material
         ' record keeps its own.
         If mMaterialID <= 0 Then mMaterialID = xNullFunctions.iNull(mParams(mParams.Length - 1).Value)
         ' After a successful save the object goes back to Unloaded.
-        mState = ObjectStates.Unloaded
+        mState = ObjectStates.NoChange
         Return True
 
     End Function

@@ -89,13 +89,13 @@ Public Class MgmtCo
 
     ' APAutomation
     Private mAPAutomation_EnablePostToGL As Boolean = False
-    Private mAPAutomation_PostToGLDate As APAutomationDate = APAutomationDate.CurrentDay
+    Private mAPAutomation_PostToGLDate As APAutomationDate = APAutomationDate.CurrentDate
 
     Private mAPAutomation_EnableAPApproval As Boolean = False
-    Private mAPAutomation_APApprovalDate As APAutomationDate = APAutomationDate.CurrentDay
+    Private mAPAutomation_APApprovalDate As APAutomationDate = APAutomationDate.CurrentDate
 
     Private mAPAutomation_EnableManagerApproval As Boolean = False
-    Private mAPAutomation_ManagerApprovalDate As APAutomationDate = APAutomationDate.CurrentDay
+    Private mAPAutomation_ManagerApprovalDate As APAutomationDate = APAutomationDate.CurrentDate
 
     Private mbOnlyShowLast4Digits As Boolean = True
 

@@ -20,7 +20,7 @@ Public Class NoteXXX
     Private mModifiedByName As String = ""
     Private mCategory As String = ""
     Private mDocuments As List(Of DocumentXXX)
-    Private mState As ObjectStates = ObjectStates.Empty
+    Private mState As ObjectStates = ObjectStates.NoChange
     ''' <summary>
     ''' Every constructor either overwrites this default or loads the value from the row.
     ''' </summary>
@@ -61,7 +61,7 @@ Public Class NoteXXX
                 Dim cd As DocumentXXX = d.Copy
                 ' Each document copy is marked Dirty so that Save writes it under the copy's new
                 ' NoteID.
-                cd.State = ObjectStates.Dirty
+                cd.State = ObjectStates.Modified
                 ' The copy's Documents getter runs LoadDocuments with NoteID 0, which gives an
                 ' empty list without querying, so only the copied documents end up in it.
                 .Documents.Add(cd)
@@ -307,7 +307,7 @@ Public Class NoteXXX
         If Globals.gUsr IsNot Nothing Then
             mUserRefID = Globals.gUsr.RefID
         End If
-        mState = ObjectStates.Dirty
+        mState = ObjectStates.Modified
         mCreateDate = Date.Now
     End Sub
 
@@ -388,7 +388,7 @@ Public Class NoteXXX
             mCreatedByName = xNullFunctions.sNull(dr("CreatedByName"))
         End If
         ' Empty marks the note as matching the database until it is changed.
-        mState = ObjectStates.Empty
+        mState = ObjectStates.NoChange
     End Sub
 
     ''' <summary>
@@ -446,13 +446,13 @@ Public Class NoteXXX
                 Dim alDocDeletes As New ArrayList
                 For Each doc As DocumentXXX In Documents
                     Select Case doc.State
-                        Case ObjectStates.Dirty, ObjectStates.Loaded
+                        Case ObjectStates.Modified, ObjectStates.NoChange
                             ' Documents are saved after the note because a new note has no NoteID
                             ' until SaveNote returns.
                             doc.ItemID = mNoteID
-                            doc.ItemType = ObjectTypes.Notes
+                            doc.ItemType = ObjectTypes.Note
                             doc.Save(erMsg)
-                            mState = ObjectStates.Empty
+                            mState = ObjectStates.NoChange
                         Case ObjectStates.Deleted
                             doc.Delete(erMsg)
                             alDocDeletes.Add(doc)
@@ -532,11 +532,11 @@ Public Class NoteXXX
         Dim sSQL As String = ""
         ' All three values are integers passed through iNull, so the SQL text holds only numbers.
         sSQL = "EXEC DeleteObject " & _
-             xNullFunctions.iNull(ObjectTypes.Notes, 1) & ", " & _
+             xNullFunctions.iNull(ObjectTypes.Note, 1) & ", " & _
              xNullFunctions.iNull(mNoteID, 1) & ", " & _
              xNullFunctions.iNull(mUserRefID, 1)
         Globals.DT.ExecuteSQL(sSQL, eMsg)
-        mState = ObjectStates.Empty
+        mState = ObjectStates.NoChange
         Return True
     End Function
 
@@ -592,7 +592,7 @@ Public Class NoteXXX
         Dim sSQL As String = ""
         Dim dsTemp As New DataSet
         Dim eMsg As String = ""
-        Dim iRefType As Enums.ObjectTypes = Enums.ObjectTypes.Notes
+        Dim iRefType As Enums.ObjectTypes = Enums.ObjectTypes.Note
         mDocuments = New List(Of DocumentXXX)
         Try
             ' A subclass named VendorNote stores its documents under the VendorNote type instead

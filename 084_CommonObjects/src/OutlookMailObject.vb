@@ -60,11 +60,11 @@ Public Class OutlookMailObject
                 ' Name, Client and SysUser all show as Contact. Types not listed give an empty
                 ' string.
                 Select Case mRecordType
-                    Case Enums.ObjectTypes.Name, Enums.ObjectTypes.Client, Enums.ObjectTypes.SysUser
+                    Case Enums.ObjectTypes.Contact, Enums.ObjectTypes.Client, Enums.ObjectTypes.User
                         Return "Contact"
                     Case Enums.ObjectTypes.ClientContact
                         Return "Client Contact"
-                    Case Enums.ObjectTypes.VendorAP, Enums.ObjectTypes.VendorAR
+                    Case Enums.ObjectTypes.Vendor, Enums.ObjectTypes.VendorContact
                         Return "Vendor"
                     Case Else
                         Return ""

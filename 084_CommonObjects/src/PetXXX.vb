@@ -18,7 +18,7 @@ Public Class PetXXX
 
 	Private mPhoto As Bitmap
 
-	Private mState As Enums.ObjectStates = Enums.ObjectStates.Empty
+	Private mState As Enums.ObjectStates = Enums.ObjectStates.NoChange
 
 	Private mParams() As OleDb.OleDbParameter
 
@@ -130,7 +130,7 @@ Public Class PetXXX
 	''' A pet built in code starts as Updated, so it counts as unsaved until Save succeeds.
 	''' </summary>
 	Public Sub New()
-		mState = Enums.ObjectStates.Updated
+		mState = Enums.ObjectStates.Modified
 	End Sub
 
 	''' <summary>
@@ -145,7 +145,7 @@ Public Class PetXXX
 		mSize = xNullFunctions.sNull(dr.Item("Size"))
 		mLicenseNumber = xNullFunctions.sNull(dr.Item("LicenseNumber"))
 		mNotes = xNullFunctions.sNull(dr.Item("Notes"))
-		mState = Enums.ObjectStates.Empty
+		mState = Enums.ObjectStates.NoChange
 	End Sub
 
 	Private Function LoadDBParameters() As OleDb.OleDbParameter()
@@ -219,7 +219,7 @@ Public Class PetXXX
 			DT.UploadObject(bytePhoto, "Pets", "PetID", "Photo", mPetID, eMsg)
 			ms.Close()
 			ms.Dispose()
-			mState = Enums.ObjectStates.Empty
+			mState = Enums.ObjectStates.NoChange
 			Return True
 		End If
 	End Function

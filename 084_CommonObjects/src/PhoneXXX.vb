@@ -159,7 +159,7 @@ Public Class PhoneXXX
         If gUsr IsNot Nothing Then mUserRefID = gUsr.RefID
         mIsPrimary = True
 
-        mState = AlmeVo.Enums.ObjectStates.sNew
+        mState = AlmeVo.Enums.ObjectStates.New
 
     End Sub
 
@@ -167,7 +167,7 @@ Public Class PhoneXXX
         mUserRefID = 0
         If gUsr IsNot Nothing Then mUserRefID = gUsr.RefID
         mIsPrimary = True
-        mState = AlmeVo.Enums.ObjectStates.sOriginal
+        mState = AlmeVo.Enums.ObjectStates.NoChange
 
         LoadPhone(dr)
 
@@ -180,7 +180,7 @@ Public Class PhoneXXX
     Public Sub New(ByVal dr As DataRow, ByVal sconnstr As String, ByVal wsurl As String, ByVal cntyp As AlmeVo.Enums.ConnectionTypes, ByVal UserRefID As Integer)
         mUserRefID = 0
         mIsPrimary = True
-        mState = AlmeVo.Enums.ObjectStates.sOriginal
+        mState = AlmeVo.Enums.ObjectStates.NoChange
         DT = New CaliberData.Data(sconnstr, wsurl, cntyp)
         mUserRefID = UserRefID
         LoadPhone(dr)
@@ -205,7 +205,7 @@ Public Class PhoneXXX
         mIsSecondary = CBool(AlmeVo.xNullFunctions.bNull(dr.Item("IsSecondary"), 0))
         mNameOption = CType(AlmeVo.xNullFunctions.iNull(dr.Item("NameOption"), 0), AlmeVo.Enums.NameOptions)
         If dr.Table.Columns.Contains("NameOptionName") = True Then mNameOptionName = AlmeVo.xNullFunctions.sNull(dr.Item("NameOptionName"), 0)
-        mState = AlmeVo.Enums.ObjectStates.sOriginal
+        mState = AlmeVo.Enums.ObjectStates.NoChange
 
     End Sub
 
@@ -261,7 +261,7 @@ Public Class PhoneXXX
 
         ' Sends the object type, this PhoneID and the user ID to DeleteObject. State is not
         ' changed here.
-        Sql = "EXEC DeleteObject " & iNull(AlmeVo.Enums.ObjectTypes.PhoneXXX, 1) & ", " & iNull(mPhoneID, 1) & ", " & iNull(mUserRefID, 1)
+        Sql = "EXEC DeleteObject " & iNull(AlmeVo.Enums.ObjectTypes.Phone, 1) & ", " & iNull(mPhoneID, 1) & ", " & iNull(mUserRefID, 1)
         Return DT.ExecuteSQL(Sql, eMsg)
 
     End Function
@@ -279,7 +279,7 @@ Public Class PhoneXXX
             .PhoneID = 0,
             .PhoneType = mPhoneType,
             .PhoneTypeName = mPhoneTypeName,
-            .State = AlmeVo.Enums.ObjectStates.sNew
+            .State = AlmeVo.Enums.ObjectStates.New
         }
     End Function
 End Class

@@ -23,7 +23,7 @@ Public Class PicRec
 	Private mBin() As Byte
 	Private mUploadPicRec As Boolean = False
 	Private mPicture As Picture
-	Private mState As Enums.ObjectStates = Enums.ObjectStates.CurrentUnmodified
+	Private mState As Enums.ObjectStates = Enums.ObjectStates.NoChange
 
 	''' <summary>
 	''' PicRecID and RefID are not copied, and the copy's State is NewState, so saving the copy
@@ -201,7 +201,7 @@ Public Class PicRec
 
 
 	Public Sub New()
-		mState = Enums.ObjectStates.NewState
+		mState = Enums.ObjectStates.New
 	End Sub
 
 	''' <summary>
@@ -217,7 +217,7 @@ Public Class PicRec
 		mDisplayOrder = xNullFunctions.iNull(dr("DisplayOrder"), 0, True)
 		mVersion = xNullFunctions.dNull(dr("Version"), 0, True)
 		mAuthor = xNullFunctions.sNull(dr("Author"), 0, True)
-		mState = Enums.ObjectStates.CurrentUnmodified
+		mState = Enums.ObjectStates.NoChange
 
 		If mFilename = "" Then
 			Dim dtDateTime As DateTime = Now
@@ -235,7 +235,7 @@ Public Class PicRec
 					mFilename = "Common Area" & strTempFileName & ".jpg"
 				End If
 			End If
-			mState = Enums.ObjectStates.ModifiedState
+			mState = Enums.ObjectStates.Modified
 			' The pause makes sure the next generated name differs from this one.
 			System.Threading.Thread.Sleep(1000)
 		End If
@@ -427,7 +427,7 @@ Public Class PicRec
 					End If
 				End If
 			End If
-			mState = Enums.ObjectStates.CurrentUnmodified
+			mState = Enums.ObjectStates.NoChange
 			Return True
 		Catch ex As Exception
 			eMsg = eMsg & Environment.NewLine & ex.ToString
@@ -443,7 +443,7 @@ Public Class PicRec
 		' and its PicRecs.ini line are left in place.
 		strSQL = "EXEC DeleteObject " & xNullFunctions.iNull(Enums.ObjectTypes.PicRec, 1, True) & ", " & xNullFunctions.iNull(mPicRecID, 1, True) & ", " & xNullFunctions.iNull(Globals.gUsr.RefID, 1, True)
 		Globals.DT.ExecuteSQL(strSQL, eMsg, Nothing)
-		mState = Enums.ObjectStates.CurrentUnmodified
+		mState = Enums.ObjectStates.NoChange
 		Return True
 	End Function
 

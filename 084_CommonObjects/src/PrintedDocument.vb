@@ -174,7 +174,7 @@ Public Class PrintedDocument
     Public Function Delete(ByRef eMsg As String) As Boolean
         Dim strSQL As String = ""
         ' DeleteObject receives the object type followed by the record key.
-        strSQL = "EXEC DeleteObject " & iNull(Enums.ObjectTypes.PrintedDocuments, 1) & ", " &
+        strSQL = "EXEC DeleteObject " & iNull(Enums.ObjectTypes.PrintedDocument, 1) & ", " &
             iNull(mPDocID, 1)
         If Not DT.ExecuteSQL(strSQL, eMsg) Then Return False
 

@@ -241,7 +241,7 @@ Public Class ProblemAction
         Dim strSQL As String = ""
         ' Removes the record as a PrintedDocumentActions object, passing the current user. gUsr
         ' must be set.
-        strSQL = String.Format("EXEC DeleteObject {0}, {1}, {2}", iNull(Enums.ObjectTypes.PrintedDocumentActions, 1), iNull(mID, 1), iNull(gUsr.RefID, 1))
+        strSQL = String.Format("EXEC DeleteObject {0}, {1}, {2}", iNull(Enums.ObjectTypes.ProblemAction, 1), iNull(mID, 1), iNull(gUsr.RefID, 1))
 
         If Not DT.ExecuteSQL(strSQL, eMsg) Then Return False
 

@@ -123,19 +123,19 @@ Public Class ScheduleItem
 
     Public Function TaskTypeString() As String
         Select Case Me.TaskType
-            Case Enums.TaskTypes.CreateValidationFiles
+            Case Enums.TaskTypes.GenerateValidationFiles
                 Return "Generate Validation Files"
-            Case Enums.TaskTypes.CreateACHFiles
+            Case Enums.TaskTypes.GenerateACHFiles
                 Return "Generate ACH Files"
-            Case Enums.TaskTypes.ApplyPayments
+            Case Enums.TaskTypes.AutoApplicationOfPayments
                 Return "Application of Payments Process"
-            Case Enums.TaskTypes.PositivePay
+            Case Enums.TaskTypes.GeneratePositivePayOutput
                 Return "Generate Positive Pay Output"
-            Case Enums.TaskTypes.AutoReconFile
+            Case Enums.TaskTypes.AutoReconciliationFile
                 Return "Download Auto Reconciliation File"
-            Case Enums.TaskTypes.CouponQueueFile
+            Case Enums.TaskTypes.GenerateCouponQueueFiles
                 Return "Generate and Upload Coupon Queue Files"
-            Case Enums.TaskTypes.GetBankStatements
+            Case Enums.TaskTypes.RetrieveBankStatements
                 Return "Retrieve Bank Statements"
             Case Enums.TaskTypes.AutomatedBankingIntegration
                 Return "Automated Banking Integration"
@@ -151,22 +151,22 @@ Public Class ScheduleItem
     ''' </summary>
     Public Function FrequencyString() As String
         Select Case mIntervalType
-            Case Enums.ScheduleIntervals.Daily
+            Case Enums.ScheduleIntervals.DailyAt
                 Return "Daily at " & mSchedTime.ToShortTimeString & "."
-            Case Enums.ScheduleIntervals.Days
+            Case Enums.ScheduleIntervals.Day
                 ' Only an Interval of exactly 1 takes the singular word.
                 Return "Every " & mInterval.ToString & " " & IIf(mInterval = 1, "day.", "days.")
-            Case Enums.ScheduleIntervals.Hours
+            Case Enums.ScheduleIntervals.Hour
                 Return "Every " & mInterval.ToString & " " & IIf(mInterval = 1, "hour.", "hours.")
-            Case Enums.ScheduleIntervals.Minutes
+            Case Enums.ScheduleIntervals.Minute
                 Return "Every " & mInterval.ToString & " " & IIf(mInterval = 1, "minute.", "minutes.")
-            Case Enums.ScheduleIntervals.Months
+            Case Enums.ScheduleIntervals.Month
                 Return "Every " & mInterval.ToString & " " & IIf(mInterval = 1, "month.", "months.")
-            Case Enums.ScheduleIntervals.MonthlyOnDate
+            Case Enums.ScheduleIntervals.MonthlyAt
                 Return "Monthly on the " & GetMonthDayString(mInterval) & " at " & mSchedTime.ToShortTimeString & "."
-            Case enums.ScheduleIntervals.Weeks
+            Case enums.ScheduleIntervals.Week
                 Return "Every " & mInterval.ToString & " " & IIf(mInterval = 1, "week.", "weeks.")
-            Case Enums.ScheduleIntervals.WeeklyOnDate
+            Case Enums.ScheduleIntervals.WeeklyAt
                 Return "Weekly on " & GetDayOfWeekString(mInterval) & " at " & mSchedTime.ToShortTimeString & "."
         End Select
         Return ""
@@ -266,17 +266,17 @@ Public Class ScheduleItem
         Dim nextRun As Date
         With mLastRun
             Select Case mIntervalType
-                Case Enums.ScheduleIntervals.Days
+                Case Enums.ScheduleIntervals.Day
                     nextRun = .AddDays(mInterval)
-                Case Enums.ScheduleIntervals.Hours
+                Case Enums.ScheduleIntervals.Hour
                     nextRun = .AddHours(mInterval)
-                Case Enums.ScheduleIntervals.Minutes
+                Case Enums.ScheduleIntervals.Minute
                     nextRun = .AddMinutes(mInterval)
-                Case Enums.ScheduleIntervals.Months
+                Case Enums.ScheduleIntervals.Month
                     ' AddMonths clamps to the last valid day, so 31 January plus one month lands
                     ' on the last day of February.
                     nextRun = .AddMonths(mInterval)
-                Case Enums.ScheduleIntervals.Weeks
+                Case Enums.ScheduleIntervals.Week
                     ' Weeks are counted as days, so Interval 3 adds 21 days.
                     nextRun = .AddDays(mInterval * 7)
             End Select

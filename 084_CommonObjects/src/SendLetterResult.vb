@@ -22,13 +22,13 @@ Public Class SendLetterResult
   Public Sub New(ByVal RecipientType As Enums.ObjectTypes, ByVal RecipientID As Integer)
     ' Nothing is looked up for an id of zero or below, except for TenantApp, which also handles
     ' those ids.
-    If RecipientID > 0 Or RecipientType = Enums.ObjectTypes.TenantApp Then
+    If RecipientID > 0 Or RecipientType = Enums.ObjectTypes.Tenant Then
       Dim ds As New DataSet
       Dim sErrors As String = ""
       Dim sCombinedSql As String = ""
       ' Types other than these three leave Recipient and Address unset.
       Select Case RecipientType
-        Case Enums.ObjectTypes.TenantApp
+        Case Enums.ObjectTypes.Tenant
           ' A positive id reads the contact directly; otherwise the name is the client's
           ' ResidentLabel, defaulting to 'Resident', and the address is that of the unit linked to
           ' the contact with the id's absolute value.
@@ -62,7 +62,7 @@ Public Class SendLetterResult
                            sNull(dr.Item("ZipCode"))
           Next
         ' Vehicle-person recipients come from ClientContacts, keyed by ClientContactID.
-        Case Enums.ObjectTypes.VehiclePerson
+        Case Enums.ObjectTypes.Vehicle
           sCombinedSql = "SELECT Name, Address1, Address2, UnitNumber, City, State, ZipCode FROM ClientContacts WHERE ClientContactID = " & iNull(RecipientID, 1)
           DT.SelectFill(sCombinedSql, "C", ds, sErrors)
           For Each dr As DataRow In ds.Tables("C").Rows

@@ -37,7 +37,7 @@ Imports StaticObjects.Classes
     Private mModifiedBy As String
     Private mAssignments As New ArrayList
     Private mAssignmentsChanged As Boolean
-    Private mObjState As AlmeVo.Enums.ObjectStates = AlmeVo.Enums.ObjectStates.Saved
+    Private mObjState As AlmeVo.Enums.ObjectStates = AlmeVo.Enums.ObjectStates.NoChange
     Private mUseAsStage As Boolean
     Private mDefaultFollowUpDays As Integer
     Private mDefaultAssessFine As Boolean
@@ -133,7 +133,7 @@ Imports StaticObjects.Classes
 
     Public ReadOnly Property UsesMaintenance()
         Get
-            Return GetUsage(AlmeVo.Enums.TemplateUsageTypes.Maintenance)
+            Return GetUsage(AlmeVo.Enums.TemplateUsageTypes.WorkOrder)
         End Get
     End Property
 
@@ -1347,7 +1347,7 @@ Imports StaticObjects.Classes
         Select Case typ
             Case AlmeVo.Enums.TemplateUsageTypes.Violation
                 Return blVio
-            Case AlmeVo.Enums.TemplateUsageTypes.Maintenance
+            Case AlmeVo.Enums.TemplateUsageTypes.WorkOrder
                 Return blAC
             Case AlmeVo.Enums.TemplateUsageTypes.Delinquency
                 Return blMain
@@ -1474,7 +1474,7 @@ Imports StaticObjects.Classes
             .NeedToDownload = False
             .NeedToUpload = True
             .NumLetters = 0
-            .ObjectState = AlmeVo.Enums.ObjectStates.Unsaved
+            .ObjectState = AlmeVo.Enums.ObjectStates.New
             ' Loads the source document first so the copy receives its RTF.
             If mRTF = "" Then LoadRTFDocument(eMsg)
             .RTF = mRTF
@@ -1555,7 +1555,7 @@ Imports StaticObjects.Classes
                 Case AlmeVo.Enums.ObjectStates.Modified
                     eMsgTemp = ""
                     If TFC.Save(eMsgTemp) Then
-                        TFC.State = AlmeVo.Enums.ObjectStates.Saved
+                        TFC.State = AlmeVo.Enums.ObjectStates.NoChange
                     Else
                         success = False
                         If eMsgTemp <> "" Then changeLog.AppendLine(eMsgTemp)

@@ -39,7 +39,7 @@ Public Class TemplateFieldCode
     Private mItemCount As Integer
     Private mItemOrder As ItemOrders
     Private mBlankText As String
-    Private mState As AlmeVo.Enums.ObjectStates = AlmeVo.Enums.ObjectStates.Active
+    Private mState As AlmeVo.Enums.ObjectStates = AlmeVo.Enums.ObjectStates.NoChange
     Private mIsImage As Boolean
 
     Public Property ID As Integer
@@ -245,7 +245,7 @@ Public Class TemplateFieldCode
     End Function
 
     Public Sub New()
-        mState = AlmeVo.Enums.ObjectStates.Active
+        mState = AlmeVo.Enums.ObjectStates.NoChange
     End Sub
 
     ''' <summary>
@@ -281,7 +281,7 @@ Public Class TemplateFieldCode
         End If
         ' Marks the object as coming from the database; a new object keeps Active until Save
         ' succeeds.
-        mState = AlmeVo.Enums.ObjectStates.Updated
+        mState = AlmeVo.Enums.ObjectStates.Modified
 
     End Sub
 
@@ -327,7 +327,7 @@ Public Class TemplateFieldCode
             If mID <= 0 Then
                 mID = AlmeVo.xNullFunctions.iNull(mParams(mParams.Length - 1).Value)
             End If
-            mState = AlmeVo.Enums.ObjectStates.Updated
+            mState = AlmeVo.Enums.ObjectStates.Modified
 
         Catch ex As Exception
             eMsg = ex.Message

@@ -301,7 +301,7 @@ Public Class Unit
 			' else is read as a bare polygon, such as "10,20|30,40", where the first pipe is
 			' at index 5. An empty string also takes this branch but adds no points.
 			If value.IndexOf("|") <> 1 Then
-				mMappedArea.ShapeType = ShapeStyles.Polygon
+				mMappedArea.ShapeType = ShapeStyles.Points
 				If mPolyData <> "" Then
 					Dim pts() As String = mPolyData.Split("|")
 					mMappedArea.Poly = Nothing
@@ -735,7 +735,7 @@ Public Class Unit
 				Select Case doc.State
 					' Only Added, Modified and Deleted items are written. Any other state is
 					' skipped.
-					Case ObjectStates.Added, ObjectStates.Modified
+					Case ObjectStates.New, ObjectStates.Modified
 						doc.Save(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, SharedObjects.Globals.gUsr), eMsg)
 					Case ObjectStates.Deleted
 						doc.Delete(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, SharedObjects.Globals.gUsr), eMsg)
@@ -743,7 +743,7 @@ Public Class Unit
 			Next
 			For Each nt As CommonClasses.Note In mNotes
 				Select Case nt.State
-					Case ObjectStates.Added, ObjectStates.Modified
+					Case ObjectStates.New, ObjectStates.Modified
 						nt.Save(eMsg, iNull(mClientID))
 					Case ObjectStates.Deleted
 						nt.Delete(eMsg)
@@ -751,7 +751,7 @@ Public Class Unit
 			Next
 			For Each pic As PicRec In mPictures
 				Select Case pic.State
-					Case ObjectStates.Added, ObjectStates.Modified
+					Case ObjectStates.New, ObjectStates.Modified
 						pic.Save(eMsg)
 					Case ObjectStates.Deleted
 						pic.Delete(eMsg)

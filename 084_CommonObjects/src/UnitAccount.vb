@@ -581,10 +581,10 @@ Public Class UnitAccount
                 docState = doc.State
 
                 Select Case docState
-                    Case Enums.ObjectStates.Insert, Enums.ObjectStates.Update
+                    Case Enums.ObjectStates.New, Enums.ObjectStates.Modified
                         Call doc.Save(New CaliberData.ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), eMsg)
 
-                    Case Enums.ObjectStates.Delete
+                    Case Enums.ObjectStates.Deleted
                         Call doc.Delete(New CaliberData.ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), eMsg)
 
                 End Select
@@ -596,10 +596,10 @@ Public Class UnitAccount
                 noteState = Note.State
 
                 Select Case noteState
-                    Case AlmeVo.Enums.ObjectStates.Insert, AlmeVo.Enums.ObjectStates.Update
+                    Case AlmeVo.Enums.ObjectStates.New, AlmeVo.Enums.ObjectStates.Modified
                         Call Note.Save(eMsg, AlmeVo.xNullFunctions.iNull(mClientID))
 
-                    Case AlmeVo.Enums.ObjectStates.Delete
+                    Case AlmeVo.Enums.ObjectStates.Deleted
                         Call Note.Delete(eMsg)
 
                 End Select
@@ -610,10 +610,10 @@ Public Class UnitAccount
                 emerCon.UnitAccountID = mID
                 emerState = emerCon.State
                 Select Case emerState
-                    Case Enums.ObjectStates.Insert, Enums.ObjectStates.Update
+                    Case Enums.ObjectStates.New, Enums.ObjectStates.Modified
                         Call emerCon.Save(eMsg)
 
-                    Case Enums.ObjectStates.Delete
+                    Case Enums.ObjectStates.Deleted
                         Call emerCon.Delete(eMsg)
 
                 End Select

@@ -200,7 +200,7 @@ Public Class UnitAccountContact
 
     Public Function Delete(ByRef eMsg As String) As Boolean
         Dim sSQL As String = ""
-        sSQL = CStr("EXEC DeleteObject " & xNullFunctions.iNull(Enums.ObjectTypes.contactemails, 1, True) & ", " & xNullFunctions.iNull(mContact.ContactID, 1, True) & ", " & xNullFunctions.iNull(mUserRefID, 1, True))
+        sSQL = CStr("EXEC DeleteObject " & xNullFunctions.iNull(Enums.ObjectTypes.Email, 1, True) & ", " & xNullFunctions.iNull(mContact.ContactID, 1, True) & ", " & xNullFunctions.iNull(mUserRefID, 1, True))
         DT.ExecuteSQL(sSQL, eMsg, Nothing)
         Return True
     End Function

@@ -104,7 +104,7 @@ Public Class VendorNoteXXX
 	Public Sub New(cnString As String, wsURLStr As String, cnType As AlmeVo.Enums.ConnectionTypes, UserID As Integer)
 		lDT = New CaliberData.Data(cnString, wsURLStr, cnType)
 		mUserID = UserID
-		State = AlmeVo.Enums.ObjectStates.obsNew
+		State = AlmeVo.Enums.ObjectStates.New
 	End Sub
 
 	''' <summary>
@@ -137,7 +137,7 @@ Public Class VendorNoteXXX
 		mAdminRating = AlmeVo.iNull(dr("AdminRating"))
 		mGroupID = AlmeVo.iNull(dr("GroupID"))
 
-		State = AlmeVo.Enums.ObjectStates.obsClean
+		State = AlmeVo.Enums.ObjectStates.NoChange
 
 	End Sub
 
@@ -186,14 +186,14 @@ Public Class VendorNoteXXX
 			For Each d As DocumentXXX In Documents
 				'Save the New and Dirty Documents
 				Select Case d.State
-					Case AlmeVo.Enums.ObjectStates.obsClean
+					Case AlmeVo.Enums.ObjectStates.NoChange
 
-					Case AlmeVo.Enums.ObjectStates.obsDirty, AlmeVo.Enums.ObjectStates.obsNew
+					Case AlmeVo.Enums.ObjectStates.Modified, AlmeVo.Enums.ObjectStates.New
 						d.ItemID = NoteID
 						d.ItemType = AlmeVo.Enums.ObjectTypes.vendornote
 						d.Save(eMsg)
-						State = AlmeVo.Enums.ObjectStates.obsClean
-					Case AlmeVo.Enums.ObjectStates.obsDeleted
+						State = AlmeVo.Enums.ObjectStates.NoChange
+					Case AlmeVo.Enums.ObjectStates.Deleted
 						d.Delete(eMsg)
 						lDeletedDocs.Add(d)
 
@@ -259,7 +259,7 @@ Public Class VendorNoteXXX
 		' All three values are integers written straight into the command text.
 		sSQL = "EXEC DeleteObject " & AlmeVo.iNull(AlmeVo.Enums.ObjectTypes.vendornote) & ", " & AlmeVo.iNull(NoteID) & ", " & AlmeVo.iNull(mUserID)
 		lDT.ExecuteSQL(sSQL, eMsg, Nothing)
-		State = AlmeVo.Enums.ObjectStates.obsDeleted
+		State = AlmeVo.Enums.ObjectStates.Deleted
 		Return True
 	End Function
 	''' <summary>

@@ -1093,7 +1093,7 @@ Public Class Violation
             ' loaders, this one queries even when the violation has no ID.
             mNotes.Clear()
             sProcParam = ""
-            sProcParam = "EXEC LoadNotes " & xNullFunctions.iNull(Enums.ObjectTypes.Violation, 1, True) & ", " & xNullFunctions.iNull(mViolationID, 1, True) & ", " & xNullFunctions.iNull(Enums.NoteTypes.Normal_Note, 1, True)
+            sProcParam = "EXEC LoadNotes " & xNullFunctions.iNull(Enums.ObjectTypes.Violation, 1, True) & ", " & xNullFunctions.iNull(mViolationID, 1, True) & ", " & xNullFunctions.iNull(Enums.NoteTypes.Violation, 1, True)
 
             dt.SelectFill(sProcParam, "N", tmpDs, errMsg)
 
@@ -1328,9 +1328,9 @@ Public Class Violation
                 ' held before. Unchanged notes are skipped, and deleted notes stay in the list
                 ' after Delete runs.
                 Select Case n.State
-                    Case Enums.ObjectStates.New, Enums.ObjectStates.Changed
+                    Case Enums.ObjectStates.New, Enums.ObjectStates.Modified
                         n.RefType = Enums.ObjectTypes.Violation
-                        n.Type = Enums.NoteTypes.Normal_Note
+                        n.Type = Enums.NoteTypes.Violation
                         n.RefID = mViolationID
                         n.Save(eMsg, xNullFunctions.iNull(mClientID, 0, True))
                     Case Enums.ObjectStates.Deleted
@@ -1342,7 +1342,7 @@ Public Class Violation
             For Each p As PicRec In mPictures
                 ' Unchanged pictures are skipped. The results of these calls are not checked, and
                 ' eMsg keeps only the last message written to it.
-                If p.State = Enums.ObjectStates.New Or p.State = Enums.ObjectStates.Changed Then
+                If p.State = Enums.ObjectStates.New Or p.State = Enums.ObjectStates.Modified Then
                     p.Save(eMsg)
                 ElseIf p.State = Enums.ObjectStates.Deleted Then
                     p.Delete(eMsg)
@@ -1351,7 +1351,7 @@ Public Class Violation
 
             'Save Voice Recordings
             For Each p As PicRec In mVoiceRecordings
-                If p.State = Enums.ObjectStates.New Or p.State = Enums.ObjectStates.Changed Then
+                If p.State = Enums.ObjectStates.New Or p.State = Enums.ObjectStates.Modified Then
                     p.Save(eMsg)
                 ElseIf p.State = Enums.ObjectStates.Deleted Then
                     p.Delete(eMsg)
@@ -1449,7 +1449,7 @@ Public Class Violation
                 ' return Nothing, which leaves the old status name empty in the text.
                 newA.Action = "Status was changed from " & Choose(mStatus + 1, "'Open'", "'Closed'", "'Monitored'") & " to 'Closed'."
                 newA.ActionDate = Now
-                newA.ActionType = Enums.ViolationActions.Change_Status
+                newA.ActionType = Enums.ViolationActions.ChangedStatus
                 newA.Author = gUsr.DisplayFL
                 newA.Printed = False
                 newA.RefType = Enums.ViolationActionReferenceTypes.None
@@ -1512,13 +1512,13 @@ Public Class Violation
                 ' Print is set to mark the letter as needing printing. Otherwise Print is cleared.
                 If sendLetterOnClose = True And onViolationCloseTemplateId > 0 Then
                     newA.Action = "Ready to send '" + onViolationCloseTemplate + "' letter."
-                    newA.ActionType = Enums.ViolationActions.Print_Letter
+                    newA.ActionType = Enums.ViolationActions.PrintedLetter
                     newA.TemplateID = onViolationCloseTemplateId
                     newA.TemplateName = onViolationCloseTemplate
                     Me.Print = True
                 Else
                     newA.Action = "Status was changed from " & Choose(mStatus + 1, "'Open'", "'Closed'", "'Monitored'") & " to 'Closed'."
-                    newA.ActionType = Enums.ViolationActions.Change_Status
+                    newA.ActionType = Enums.ViolationActions.ChangedStatus
                     newA.TemplateID = 0
                     newA.TemplateName = ""
                     Me.Print = False
@@ -1641,7 +1641,7 @@ Public Class Violation
                         Dim newA As ViolationAction = Nothing
                         Dim iNewFineID As Integer = 0
                         'Copy Fines
-                        If oA.ActionType = Enums.ViolationActions.Fine_Assessed And bPostFines = True Then
+                        If oA.ActionType = Enums.ViolationActions.Fined And bPostFines = True Then
                             ' Fine actions refer to their fine through RefID. Without a positive
                             ' RefID no fine is copied, and the action is copied with fine ID 0.
                             Dim lastFineID As Integer = oA.RefID
@@ -1729,7 +1729,7 @@ Public Class Violation
                         End If
 
                         'Copy Actions
-                        If oA.ActionType <> Enums.ViolationActions.Violation_Assigned And oA.ActionType <> Enums.ViolationActions.Violation_Notice_Printed And oA.ActionType <> Enums.ViolationActions.Status_All_Vehicles_Immobilize And (oA.ActionType <> Enums.ViolationActions.Fine_Assessed Or bPostFines = True) Then
+                        If oA.ActionType <> Enums.ViolationActions.Created And oA.ActionType <> Enums.ViolationActions.PrintedLetter And oA.ActionType <> Enums.ViolationActions.Status_All_Vehicles_Immobilize And (oA.ActionType <> Enums.ViolationActions.Fined Or bPostFines = True) Then
                             If oA.Duplicate(v1.ViolationID, iNewFineID, newA, eMsg) Then
                                 If Not newA Is Nothing Then
                                     v1.Actions.Add(newA)
@@ -1740,7 +1740,7 @@ Public Class Violation
                     Next
                     ' If the last copied action queues a letter, the new violation is flagged for
                     ' printing and saved again.
-                    If lastAType = Enums.ViolationActions.Print_Letter Then
+                    If lastAType = Enums.ViolationActions.PrintedLetter Then
                         v1.Print = True
                         v1.Save(eMsg)
                     End If
@@ -2287,10 +2287,10 @@ Public Class Violation
                                 ' short time format, so the stored time comes from when the
                                 ' advance runs, not from dtActionDate.
                                 tmpAction.ActionDate = dtActionDate.ToShortDateString & " " & Now.ToShortTimeString
-                                tmpAction.ActionType = AlmeVo.Enums.ViolationActions.Fine_Assessed
+                                tmpAction.ActionType = AlmeVo.Enums.ViolationActions.Fined
                                 tmpAction.Author = gUsr.DisplayFL
                                 tmpAction.Printed = False
-                                tmpAction.RefType = AlmeVo.Enums.ViolationActionReferenceTypes.Fines
+                                tmpAction.RefType = AlmeVo.Enums.ViolationActionReferenceTypes.Fine
                                 tmpAction.RefID = oFine.FineID
                                 tmpAction.Source = Violation.ViolationSources.Desktop
                                 tmpAction.StageID = mNextStage.StageID
@@ -2320,7 +2320,7 @@ Public Class Violation
                         ' current clock. With Now at 14:05:30, the action lands on the action day
                         ' at 14:05:30.
                         tmpAction.ActionDate = New DateTime(dtActionDate.Year, dtActionDate.Month, dtActionDate.Day, Now.Hour, Now.Minute, Now.Second)
-                        tmpAction.ActionType = AlmeVo.Enums.ViolationActions.Print_Letter
+                        tmpAction.ActionType = AlmeVo.Enums.ViolationActions.PrintedLetter
                         tmpAction.Author = gUsr.DisplayFL
 
                         tmpAction.Printed = False
@@ -2331,7 +2331,7 @@ Public Class Violation
                         ' When a fine was written, the letter action refers to it, so the notice
                         ' and the fine stay linked.
                         If Not oFine Is Nothing Then
-                            tmpAction.RefType = AlmeVo.Enums.ViolationActionReferenceTypes.Fines
+                            tmpAction.RefType = AlmeVo.Enums.ViolationActionReferenceTypes.Fine
                             tmpAction.RefID = oFine.FineID
                         Else
                             tmpAction.RefType = AlmeVo.Enums.ViolationActionReferenceTypes.None
@@ -2512,10 +2512,10 @@ Public Class Violation
                                 tmpAction.Action = String.Format("Assessed fine in the amount of:  {0}.", FormatCurrency(mNextStage.FineAmount))
                                 System.Windows.Forms.Application.DoEvents()
                                 tmpAction.ActionDate = dtActionDate.ToShortDateString & " " & Now.ToShortTimeString
-                                tmpAction.ActionType = AlmeVo.Enums.ViolationActions.Fine_Assessed
+                                tmpAction.ActionType = AlmeVo.Enums.ViolationActions.Fined
                                 tmpAction.Author = gUsr.DisplayFL
                                 tmpAction.Printed = False
-                                tmpAction.RefType = AlmeVo.Enums.ViolationActionReferenceTypes.Fines
+                                tmpAction.RefType = AlmeVo.Enums.ViolationActionReferenceTypes.Fine
                                 tmpAction.RefID = oFine.FineID
                                 tmpAction.Source = Violation.ViolationSources.Desktop
                                 tmpAction.StageID = mNextStage.StageID
@@ -2538,14 +2538,14 @@ Public Class Violation
                         tmpAction.Action = String.Format("Ready to send '{0}' letter.", mNextStage.TemplateName)
                         System.Windows.Forms.Application.DoEvents()
                         tmpAction.ActionDate = New DateTime(dtActionDate.Year, dtActionDate.Month, dtActionDate.Day, Now.Hour, Now.Minute, Now.Second)
-                        tmpAction.ActionType = AlmeVo.Enums.ViolationActions.Print_Letter
+                        tmpAction.ActionType = AlmeVo.Enums.ViolationActions.PrintedLetter
                         tmpAction.Author = gUsr.DisplayFL
 
                         tmpAction.Printed = False
                         mPrint = True
 
                         If Not oFine Is Nothing Then
-                            tmpAction.RefType = AlmeVo.Enums.ViolationActionReferenceTypes.Fines
+                            tmpAction.RefType = AlmeVo.Enums.ViolationActionReferenceTypes.Fine
                             tmpAction.RefID = oFine.FineID
                         Else
                             tmpAction.RefType = AlmeVo.Enums.ViolationActionReferenceTypes.None

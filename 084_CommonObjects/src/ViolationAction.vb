@@ -412,16 +412,16 @@ Public Class ViolationAction
 
 
             'This section saves any pdoclinks to the actionpdoclink table
-            If ((ActionType = Enums.ViolationActions.DocumentGenerated) Or (ActionType = Enums.ViolationActions.FineGenerated)) AndAlso Not mPDocIDList Is Nothing AndAlso mPDocIDList.Count > 0 Then
+            If ((ActionType = Enums.ViolationActions.PrintedLetter) Or (ActionType = Enums.ViolationActions.Fined)) AndAlso Not mPDocIDList Is Nothing AndAlso mPDocIDList.Count > 0 Then
                 ' One SaveActionPDocLink call per document ID. The action row is already saved at
                 ' this point. The loop stops at the first failed link without showing a message,
                 ' so erMsg carries the error back.
                 For Each i As Integer In mPDocIDList
                     Dim arrPList As New ArrayList
                     Dim params() As OleDb.OleDbParameter
-                    ' The link points at this action through ObjectTypes.Action and mID, not
+                    ' The link points at this action through ObjectTypes.ViolationAction and mID, not
                     ' through the action's own RefType and RefID.
-                    arrPList.Add(AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, Enums.ObjectTypes.Action, "@RefType", ParameterDirection.Input))
+                    arrPList.Add(AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, Enums.ObjectTypes.ViolationAction, "@RefType", ParameterDirection.Input))
                     arrPList.Add(AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, mID, "@RefID", ParameterDirection.Input))
                     arrPList.Add(AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Date, mActionDate, "@ActionDate", ParameterDirection.Input))
                     arrPList.Add(AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, i, "@PDocID", ParameterDirection.Input))
@@ -446,7 +446,7 @@ Public Class ViolationAction
 
         'Run the Stored Procedure
         SQL = String.Format("EXEC DeleteObject {0}, {1}, {2}",
-                            xNullFunctions.iNull(Enums.ObjectTypes.VAction, 1),
+                            xNullFunctions.iNull(Enums.ObjectTypes.ViolationAction, 1),
                             xNullFunctions.iNull(mID, 1),
                             xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1))
         If Not Globals.DT.ExecuteSQL(SQL, eMsg) Then

@@ -92,7 +92,7 @@ Public Class frmAutomatedBankingIntegration
                 ' weekly runs.
                 mySchedItem2 = mSchedItem.IntervalType
                 Select Case mySchedItem2
-                    Case ScheduleIntervals.DailyAtSpecifiedTime
+                    Case ScheduleIntervals.DailyAt
                         SetTimePickerTime(mSchedItem.ScheduledTime)
                     Case ScheduleIntervals.Day
                         nudInterval.Value = mSchedItem.Interval
@@ -102,7 +102,7 @@ Public Class frmAutomatedBankingIntegration
                         nudInterval.Value = mSchedItem.Interval
                     Case ScheduleIntervals.Month
                         nudInterval.Value = mSchedItem.Interval
-                    Case ScheduleIntervals.MonthlyAtSpecifiedDayAndTime
+                    Case ScheduleIntervals.MonthlyAt
                         For Each sDay As String In cmbDayOfMonth.Items
                             ' A monthly Interval of 15 selects the "15" entry. If no entry
                             ' matches, the day combo stays empty.
@@ -114,7 +114,7 @@ Public Class frmAutomatedBankingIntegration
                         SetTimePickerTime(mSchedItem.ScheduledTime)
                     Case ScheduleIntervals.Week
                         nudInterval.Value = mSchedItem.Interval
-                    Case ScheduleIntervals.WeeklyAtSpecifiedDayAndTime
+                    Case ScheduleIntervals.WeeklyAt
                         ' The weekday index follows the list order, with Sunday = 0 and Saturday =
                         ' 6. Wednesday is therefore stored as 3, matching the SelectedIndex saved
                         ' in btnSave_Click.
@@ -175,7 +175,7 @@ Public Class frmAutomatedBankingIntegration
 
                     Select Case sip.ParamType
 
-                        Case SchedulerParamTypes.ABIBank
+                        Case SchedulerParamTypes.AutoBankInt_Bank
                             For Each li As ListItem In Me.cmbBanks.Items
                                 If li.Value = xNullFunctions.iNull(sip.ParamValue) Then
                                     Me.cmbBanks.SelectedItem = li
@@ -185,25 +185,25 @@ Public Class frmAutomatedBankingIntegration
 
                         Case SchedulerParamTypes.ABIPPRequireValidForAutoRec
                             chkTALBEROPriorAccountValidation.Checked = xNullFunctions.bNull(sip.ParamValue)
-                        Case SchedulerParamTypes.ProcessLockbox
+                        Case SchedulerParamTypes.AutoBankInt_Lockbox_Process
                             chkProcessLockbox.Checked = xNullFunctions.bNull(sip.ParamValue)
-                        Case SchedulerParamTypes.UsePriorAccountNumbers
+                        Case SchedulerParamTypes.AutoBankInt_Lockbox_UsePriorAccountNumbers
                             chkUsePriorAccountNumbers.Checked = xNullFunctions.bNull(sip.ParamValue)
-                        Case SchedulerParamTypes.UseTodayAsPostingDate
+                        Case SchedulerParamTypes.AutoBankInt_Lockbox_UseTodayAsPostingDate
                             chkUseTodayAsPostingDate.Checked = xNullFunctions.bNull(sip.ParamValue)
-                        Case SchedulerParamTypes.UseCustomDescription
+                        Case SchedulerParamTypes.AutoBankInt_Lockbox_UseCustomDefinition
                             chkUseCustomDescription.Checked = xNullFunctions.bNull(sip.ParamValue)
-                        Case SchedulerParamTypes.CustomDescription
+                        Case SchedulerParamTypes.AutoBankInt_Lockbox_CustomDefinitionText
                             txtCustomDescription.Text = xNullFunctions.sNull(sip.ParamValue)
-                        Case SchedulerParamTypes.ProcessTransactions
+                        Case SchedulerParamTypes.AutoBankInt_Transactions_Process
                             chkProcessTransactions.Checked = xNullFunctions.bNull(sip.ParamValue)
-                        Case SchedulerParamTypes.AlertForNSF
+                        Case SchedulerParamTypes.AutoBankInt_Transactions_AlertForNSF
                             chkAlertForNSF.Checked = xNullFunctions.bNull(sip.ParamValue)
-                        Case SchedulerParamTypes.AlertForNewBankStatements
+                        Case SchedulerParamTypes.AutoBankInt_Statements_AlertForNew
                             chkAlertForNewStatements.Checked = xNullFunctions.bNull(sip.ParamValue)
-                        Case SchedulerParamTypes.AlertIfProcessNotComplete
+                        Case SchedulerParamTypes.AutoBankInt_Deadline_SendAlert
                             chkAlertIfProcessNotComplete.Checked = xNullFunctions.bNull(sip.ParamValue)
-                        Case SchedulerParamTypes.AlertIfProcessNotCompleteTime
+                        Case SchedulerParamTypes.AutoBankInt_Deadline_Time
                             ' The time is stored as a short time string, so today's date is
                             ' prefixed to parse it back into a Date.
                             dpAlertIfProcessNotComplete.Value = xNullFunctions.dNull(Today.ToShortDateString & " " & sip.ParamValue)
@@ -214,19 +214,19 @@ Public Class frmAutomatedBankingIntegration
                                 MessageBox.Show(erMsg, gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                                 Exit Try
                             End If
-                        Case SchedulerParamTypes.ProcessingStartDate
+                        Case SchedulerParamTypes.AutoBankInt_Processing_StartDate
                             ' A stored value of "12:00 AM" is treated as no date and becomes
                             ' today. This value is the lower bound checked in
                             ' dpProcessingStartDate_ValueChanged.
                             mOrigProcessingStartDate = xNullFunctions.dNull(IIf(sip.ParamValue = "12:00 AM", Today, sip.ParamValue))
                             dpProcessingStartDate.Value = xNullFunctions.dNull(IIf(sip.ParamValue = "12:00 AM", Today, sip.ParamValue))
-                        Case SchedulerParamTypes.ConnectLiveUsername
+                        Case SchedulerParamTypes.AutoBankInt_ConnectLive_Username
                             txtConnectLiveUsername.Text = xNullFunctions.sNull(sip.ParamValue)
-                        Case SchedulerParamTypes.ConnectLivePassword
+                        Case SchedulerParamTypes.AutoBankInt_ConnectLive_Password
                             ' Stored with ENCRYPT64 in btnSave_Click; both sides must use the same
                             ' pair.
                             txtConnectLivePassword.Text = DECRYPT64(xNullFunctions.sNull(sip.ParamValue))
-                        Case SchedulerParamTypes.ProcessChargebacks
+                        Case SchedulerParamTypes.AutoBankInt_Chargebacks_Process
                             chkProcessChargebacks.Checked = xNullFunctions.bNull(sip.ParamValue)
                         Case SchedulerParamTypes.qbFTPHost
                             'no longer used
@@ -255,7 +255,7 @@ Public Class frmAutomatedBankingIntegration
                         If dList.Tag = AdvancedIntegrationBanks.pentegra Then
                             Dim siID As Integer = 0
 
-                            Globals.DT.SelectScalarObject("SELECT ItemID FROM ScheduleItems WHERE TaskType = " & TaskTypes.DataVaultValidation, siID, "i", erMsg)
+                            Globals.DT.SelectScalarObject("SELECT ItemID FROM ScheduleItems WHERE TaskType = " & TaskTypes.GenerateDataVaultAutomatedValidations, siID, "i", erMsg)
 
                             If siID <> 0 Then
                                 Dim bValue As Boolean = False
@@ -341,7 +341,7 @@ Public Class frmAutomatedBankingIntegration
 
         mSchedItem.IntervalType = CType(CType(cmbIntervalType.SelectedItem, ComboObj).ID, ScheduleIntervals)
         Select Case mSchedItem.IntervalType
-            Case ScheduleIntervals.DailyAtSpecifiedTime
+            Case ScheduleIntervals.DailyAt
                 iPeriod = 0
             Case ScheduleIntervals.Day
                 iPeriod = nudInterval.Value
@@ -351,11 +351,11 @@ Public Class frmAutomatedBankingIntegration
                 iPeriod = nudInterval.Value
             Case ScheduleIntervals.Month
                 iPeriod = nudInterval.Value
-            Case ScheduleIntervals.MonthlyAtSpecifiedDayAndTime
+            Case ScheduleIntervals.MonthlyAt
                 iPeriod = cmbDayOfMonth.SelectedItem
             Case ScheduleIntervals.Week
                 iPeriod = nudInterval.Value
-            Case ScheduleIntervals.WeeklyAtSpecifiedDayAndTime
+            Case ScheduleIntervals.WeeklyAt
                 iPeriod = cmbDayofWeek.SelectedIndex
         End Select
 
@@ -371,34 +371,34 @@ Public Class frmAutomatedBankingIntegration
 
         ' Every value is stored as its ToString text, so checkboxes save "True" or "False".
         ' LoadData reads them back with bNull.
-        FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.ProcessLockbox, chkProcessLockbox.Checked)
-        FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.UsePriorAccountNumbers, chkUsePriorAccountNumbers.Checked)
-        FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.UseTodayAsPostingDate, chkUseTodayAsPostingDate.Checked)
-        FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.UseCustomDescription, chkUseCustomDescription.Checked)
-        FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.CustomDescription, txtCustomDescription.Text)
-        FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.ProcessTransactions, chkProcessTransactions.Checked)
-        FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.AlertForNSF, chkAlertForNSF.Checked)
-        FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.AlertForNewBankStatements, chkAlertForNewStatements.Checked)
-        FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.AlertIfProcessNotComplete, chkAlertIfProcessNotComplete.Checked)
+        FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.AutoBankInt_Lockbox_Process, chkProcessLockbox.Checked)
+        FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.AutoBankInt_Lockbox_UsePriorAccountNumbers, chkUsePriorAccountNumbers.Checked)
+        FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.AutoBankInt_Lockbox_UseTodayAsPostingDate, chkUseTodayAsPostingDate.Checked)
+        FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.AutoBankInt_Lockbox_UseCustomDefinition, chkUseCustomDescription.Checked)
+        FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.AutoBankInt_Lockbox_CustomDefinitionText, txtCustomDescription.Text)
+        FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.AutoBankInt_Transactions_Process, chkProcessTransactions.Checked)
+        FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.AutoBankInt_Transactions_AlertForNSF, chkAlertForNSF.Checked)
+        FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.AutoBankInt_Statements_AlertForNew, chkAlertForNewStatements.Checked)
+        FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.AutoBankInt_Deadline_SendAlert, chkAlertIfProcessNotComplete.Checked)
         ' Saved as a short time string, which LoadData prefixes with today's date when loading.
-        FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.AlertIfProcessNotCompleteTime, Me.dpAlertIfProcessNotComplete.Value.ToShortTimeString)
-        FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.ABIBank, CType(Me.cmbBanks.SelectedItem, ListItem).Value)
+        FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.AutoBankInt_Deadline_Time, Me.dpAlertIfProcessNotComplete.Value.ToShortTimeString)
+        FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.AutoBankInt_Bank, CType(Me.cmbBanks.SelectedItem, ListItem).Value)
         ' Saved as a short date string and read back through dNull in LoadData.
-        FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.ProcessingStartDate, Me.dpProcessingStartDate.Value.ToShortDateString)
+        FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.AutoBankInt_Processing_StartDate, Me.dpProcessingStartDate.Value.ToShortDateString)
         ' When the credentials group is hidden, empty strings are saved so earlier credentials do
         ' not stay on the task.
         If grpConnectLive.Visible Then
-            FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.ConnectLiveUsername, Me.txtConnectLiveUsername.Text)
-            FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.ConnectLivePassword, ENCRYPT64(Me.txtConnectLivePassword.Text))
+            FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.AutoBankInt_ConnectLive_Username, Me.txtConnectLiveUsername.Text)
+            FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.AutoBankInt_ConnectLive_Password, ENCRYPT64(Me.txtConnectLivePassword.Text))
         Else
-            FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.ConnectLiveUsername, "")
-            FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.ConnectLivePassword, "")
+            FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.AutoBankInt_ConnectLive_Username, "")
+            FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.AutoBankInt_ConnectLive_Password, "")
         End If
         ' A hidden chargeback option is saved as False, not as its checked state.
         If chkProcessChargebacks.Visible Then
-            FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.ProcessChargebacks, chkProcessChargebacks.Checked)
+            FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.AutoBankInt_Chargebacks_Process, chkProcessChargebacks.Checked)
         Else
-            FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.ProcessChargebacks, False)
+            FindOrCreateParameter(mSchedItem.Parameters, TaskTypes.AutomatedBankingIntegration, SchedulerParamTypes.AutoBankInt_Chargebacks_Process, False)
         End If
 
         Dim p As DataGridViewRow
@@ -434,13 +434,13 @@ Public Class frmAutomatedBankingIntegration
             If CType(Me.cmbBanks.SelectedItem, ListItem).Tag = AdvancedIntegrationBanks.pentegra Then
                 Dim id As Integer = 0
 
-                Globals.DT.SelectScalarObject("SELECT ItemID FROM ScheduleItems WHERE TaskType = " & TaskTypes.DataVaultValidation, id, "i", erMsg)
+                Globals.DT.SelectScalarObject("SELECT ItemID FROM ScheduleItems WHERE TaskType = " & TaskTypes.GenerateDataVaultAutomatedValidations, id, "i", erMsg)
 
                 ' Creates the Data Vault validation item when none exists, then reads its ItemID
                 ' again. IntervalType 5 is "Daily at specified time" in the interval list.
                 If id = 0 Then
-                    Globals.DT.ExecuteSQL("INSERT INTO ScheduleItems (ItemName, TaskType, IntervalType, Interval, TaskID, SchedTime, Inactive) VALUES ('Data Vault Automated Validation', " & TaskTypes.DataVaultValidation & ", 5, 0, 0, '2017-02-14 23:00:00.000', 0)", erMsg)
-                    Globals.DT.SelectScalarObject("SELECT ItemID FROM ScheduleItems WHERE TaskType = " & TaskTypes.DataVaultValidation, id, "i", erMsg)
+                    Globals.DT.ExecuteSQL("INSERT INTO ScheduleItems (ItemName, TaskType, IntervalType, Interval, TaskID, SchedTime, Inactive) VALUES ('Data Vault Automated Validation', " & TaskTypes.GenerateDataVaultAutomatedValidations & ", 5, 0, 0, '2017-02-14 23:00:00.000', 0)", erMsg)
+                    Globals.DT.SelectScalarObject("SELECT ItemID FROM ScheduleItems WHERE TaskType = " & TaskTypes.GenerateDataVaultAutomatedValidations, id, "i", erMsg)
                 End If
 
 

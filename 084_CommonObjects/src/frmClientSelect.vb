@@ -121,9 +121,9 @@ Public Class frmClientSelect
         If Prompt <> "" Then
             Me.lblPrompt.Text = Prompt
         End If
-        If tfot = AlmeVo.Enums.TaxFormOutputTypes._1096 Then
+        If tfot = AlmeVo.Enums.TaxFormOutputTypes.Form1096 Then
             Me.chkCentralDisbursing1.Text = "Output 1096's for Central Disbursing"
-        ElseIf tfot = AlmeVo.Enums.TaxFormOutputTypes._1099 Then
+        ElseIf tfot = AlmeVo.Enums.TaxFormOutputTypes.Form1099 Then
             Me.chkCentralDisbursing1.Text = "Output 1099's for Central Disbursing"
         End If
         Me.chkTreatCDAsStandard.Text = "Treat Central Disbursing Payments as Standard Payments"

@@ -38,7 +38,7 @@ Public Class frmMailingMatrixDefaults
                 Dim ldgr As New DataGridViewRow
                 larrMM.Add(lMailingMatrix)
                 'first contact type
-                Dim lcontactDefault As New MailMatrixDefaultByType(MMContactDefaultTypes.BecomingPrimaryOwner, xNullFunctions.iNull(ldr.Item("MailingMatrixID"), 0, xNullFunctions.vbZeroLen.NullIsZero))
+                Dim lcontactDefault As New MailMatrixDefaultByType(MMContactDefaultTypes.PrimaryOwner, xNullFunctions.iNull(ldr.Item("MailingMatrixID"), 0, xNullFunctions.vbZeroLen.NullIsZero))
                 ' Populate runs once for each matching MMD row. When no row matches, the entry
                 ' keeps whatever its constructor set.
                 For Each ldrContactDefault As DataRow In lds.Tables("MMD").Select("CorrespondenceTypeID = " & xNullFunctions.iNull(lMailingMatrix.MailingMatrixID, 1, xNullFunctions.vbZeroLen.NullIsZero) & " AND ContactType = " & xNullFunctions.iNull(lcontactDefault.MailingMatrixContactType, 1, xNullFunctions.vbZeroLen.NullIsZero))
@@ -47,14 +47,14 @@ Public Class frmMailingMatrixDefaults
 
                 Next
                 lMailingMatrix.ContactDefaultTypes.Add(lcontactDefault)
-                lcontactDefault = New MailMatrixDefaultByType(MMContactDefaultTypes.BecomingOwner, xNullFunctions.iNull(ldr.Item("MailingMatrixID"), 0, xNullFunctions.vbZeroLen.NullIsZero))
+                lcontactDefault = New MailMatrixDefaultByType(MMContactDefaultTypes.Owner, xNullFunctions.iNull(ldr.Item("MailingMatrixID"), 0, xNullFunctions.vbZeroLen.NullIsZero))
                 For Each ldrContactDefault As DataRow In lds.Tables("MMD").Select("CorrespondenceTypeID = " & xNullFunctions.iNull(lMailingMatrix.MailingMatrixID, 1, xNullFunctions.vbZeroLen.NullIsZero) & " AND ContactType = " & xNullFunctions.iNull(lcontactDefault.MailingMatrixContactType, 1, xNullFunctions.vbZeroLen.NullIsZero))
 
                     lcontactDefault.Populate(ldrContactDefault)
 
                 Next
                 lMailingMatrix.ContactDefaultTypes.Add(lcontactDefault)
-                lcontactDefault = New MailMatrixDefaultByType(MMContactDefaultTypes.BecomingNonOwner, xNullFunctions.iNull(ldr.Item("MailingMatrixID"), 0, xNullFunctions.vbZeroLen.NullIsZero))
+                lcontactDefault = New MailMatrixDefaultByType(MMContactDefaultTypes.NonOwner, xNullFunctions.iNull(ldr.Item("MailingMatrixID"), 0, xNullFunctions.vbZeroLen.NullIsZero))
                 For Each ldrContactDefault As DataRow In lds.Tables("MMD").Select("CorrespondenceTypeID = " & xNullFunctions.iNull(lMailingMatrix.MailingMatrixID, 1, xNullFunctions.vbZeroLen.NullIsZero) & " AND ContactType = " & xNullFunctions.iNull(lcontactDefault.MailingMatrixContactType, 1, xNullFunctions.vbZeroLen.NullIsZero))
 
                     lcontactDefault.Populate(ldrContactDefault)
@@ -152,7 +152,7 @@ Public Class frmMailingMatrixDefaults
             End If
             Dim lcmdt As MailMatrixDefaultByType
             'becoming primary owner
-            lcmdt = lmm.ContactDefaultTypes.Find(Function(x) x.MailingMatrixContactType = MMContactDefaultTypes.BecomingPrimaryOwner)
+            lcmdt = lmm.ContactDefaultTypes.Find(Function(x) x.MailingMatrixContactType = MMContactDefaultTypes.PrimaryOwner)
             ' The owner and non-owner lookups sit inside this check without their own null checks.
             ' LoadDefaults always adds all three role entries, so for items loaded there Find
             ' returns a value.
@@ -162,13 +162,13 @@ Public Class frmMailingMatrixDefaults
                 chkPrimaryDefaultEmail.Checked = lcmdt.EmailDefault
                 chkPrimaryDefaultEmail.Enabled = lmm.EmailEnabled
                 'becoming owner
-                lcmdt = lmm.ContactDefaultTypes.Find(Function(x) x.MailingMatrixContactType = MMContactDefaultTypes.BecomingOwner)
+                lcmdt = lmm.ContactDefaultTypes.Find(Function(x) x.MailingMatrixContactType = MMContactDefaultTypes.Owner)
                 chkOwnerDefaultEmail.Checked = lcmdt.EmailDefault
                 chkOwnerDefaultEmail.Enabled = lmm.EmailEnabled
                 chkOwnerDefaultMail.Checked = lcmdt.MailDefault
                 chkOwnerDefaultMail.Enabled = lmm.MailEnabled
                 'becoming non owner
-                lcmdt = lmm.ContactDefaultTypes.Find(Function(x) x.MailingMatrixContactType = MMContactDefaultTypes.BecomingNonOwner)
+                lcmdt = lmm.ContactDefaultTypes.Find(Function(x) x.MailingMatrixContactType = MMContactDefaultTypes.NonOwner)
                 chkNonOwnerDefaultEmail.Checked = lcmdt.EmailDefault
                 chkNonOwnerDefaultEmail.Enabled = lmm.EmailEnabled
                 chkNonOwnerDefaultMail.Checked = lcmdt.MailDefault
@@ -280,7 +280,7 @@ Public Class frmMailingMatrixDefaults
             If lstMM.SelectedItem IsNot Nothing Then
                 ' This assumes the selected item has a BecomingPrimaryOwner entry, as LoadDefaults
                 ' always adds one. Without one, Find returns Nothing and this line throws.
-                DirectCast(lstMM.SelectedItem, MailingMatrixDefault).ContactDefaultTypes.Find(Function(x) x.MailingMatrixContactType = MMContactDefaultTypes.BecomingPrimaryOwner).MailDefault = chkPrimaryDefaultMail.Checked
+                DirectCast(lstMM.SelectedItem, MailingMatrixDefault).ContactDefaultTypes.Find(Function(x) x.MailingMatrixContactType = MMContactDefaultTypes.PrimaryOwner).MailDefault = chkPrimaryDefaultMail.Checked
 
             End If
         End If
@@ -289,7 +289,7 @@ Public Class frmMailingMatrixDefaults
     Private Sub chkPrimaryDefaultEMail_CheckedChanged(sender As Object, e As EventArgs) Handles chkPrimaryDefaultEmail.CheckedChanged
         If Not mbLoading Then
             If lstMM.SelectedItem IsNot Nothing Then
-                DirectCast(lstMM.SelectedItem, MailingMatrixDefault).ContactDefaultTypes.Find(Function(x) x.MailingMatrixContactType = MMContactDefaultTypes.BecomingPrimaryOwner).EmailDefault = chkPrimaryDefaultEmail.Checked
+                DirectCast(lstMM.SelectedItem, MailingMatrixDefault).ContactDefaultTypes.Find(Function(x) x.MailingMatrixContactType = MMContactDefaultTypes.PrimaryOwner).EmailDefault = chkPrimaryDefaultEmail.Checked
             End If
         End If
     End Sub
@@ -297,7 +297,7 @@ Public Class frmMailingMatrixDefaults
     Private Sub chkOwnerDefaultMail_CheckedChanged(sender As Object, e As EventArgs) Handles chkOwnerDefaultMail.CheckedChanged
         If Not mbLoading Then
             If lstMM.SelectedItem IsNot Nothing Then
-                DirectCast(lstMM.SelectedItem, MailingMatrixDefault).ContactDefaultTypes.Find(Function(x) x.MailingMatrixContactType = MMContactDefaultTypes.BecomingOwner).MailDefault = chkOwnerDefaultMail.Checked
+                DirectCast(lstMM.SelectedItem, MailingMatrixDefault).ContactDefaultTypes.Find(Function(x) x.MailingMatrixContactType = MMContactDefaultTypes.Owner).MailDefault = chkOwnerDefaultMail.Checked
 
             End If
         End If
@@ -306,7 +306,7 @@ Public Class frmMailingMatrixDefaults
     Private Sub chkOwnerDefaultEmail_CheckedChanged(sender As Object, e As EventArgs) Handles chkOwnerDefaultEmail.CheckedChanged
         If Not mbLoading Then
             If lstMM.SelectedItem IsNot Nothing Then
-                DirectCast(lstMM.SelectedItem, MailingMatrixDefault).ContactDefaultTypes.Find(Function(x) x.MailingMatrixContactType = MMContactDefaultTypes.BecomingOwner).EmailDefault = chkOwnerDefaultEmail.Checked
+                DirectCast(lstMM.SelectedItem, MailingMatrixDefault).ContactDefaultTypes.Find(Function(x) x.MailingMatrixContactType = MMContactDefaultTypes.Owner).EmailDefault = chkOwnerDefaultEmail.Checked
             End If
         End If
     End Sub
@@ -314,7 +314,7 @@ Public Class frmMailingMatrixDefaults
     Private Sub chkNonOwnerDefaultMail_CheckedChanged(sender As Object, e As EventArgs) Handles chkNonOwnerDefaultMail.CheckedChanged
         If Not mbLoading Then
             If lstMM.SelectedItem IsNot Nothing Then
-                DirectCast(lstMM.SelectedItem, MailingMatrixDefault).ContactDefaultTypes.Find(Function(x) x.MailingMatrixContactType = MMContactDefaultTypes.BecomingNonOwner).MailDefault = chkNonOwnerDefaultMail.Checked
+                DirectCast(lstMM.SelectedItem, MailingMatrixDefault).ContactDefaultTypes.Find(Function(x) x.MailingMatrixContactType = MMContactDefaultTypes.NonOwner).MailDefault = chkNonOwnerDefaultMail.Checked
             End If
         End If
     End Sub
@@ -322,7 +322,7 @@ Public Class frmMailingMatrixDefaults
     Private Sub chkNonOwnerDefaultEmail_CheckedChanged_1(sender As Object, e As EventArgs) Handles chkNonOwnerDefaultEmail.CheckedChanged
         If Not mbLoading Then
             If lstMM.SelectedItem IsNot Nothing Then
-                DirectCast(lstMM.SelectedItem, MailingMatrixDefault).ContactDefaultTypes.Find(Function(x) x.MailingMatrixContactType = MMContactDefaultTypes.BecomingNonOwner).EmailDefault = chkNonOwnerDefaultEmail.Checked
+                DirectCast(lstMM.SelectedItem, MailingMatrixDefault).ContactDefaultTypes.Find(Function(x) x.MailingMatrixContactType = MMContactDefaultTypes.NonOwner).EmailDefault = chkNonOwnerDefaultEmail.Checked
             End If
         End If
     End Sub

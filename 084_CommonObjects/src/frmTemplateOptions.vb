@@ -69,22 +69,22 @@ Public Class frmTemplateOptions
     Private Sub LoadUsageTypes()
 
         Me.clbUsageTypes.Items.Clear()
-        Me.clbUsageTypes.Items.Add(New ListItem("Violation Letter", AlmeVo.Enums.TemplateUsageTypes.ViolationLetter))
+        Me.clbUsageTypes.Items.Add(New ListItem("Violation Letter", AlmeVo.Enums.TemplateUsageTypes.Violation))
         Me.clbUsageTypes.Items.Add(New ListItem("Work Order", AlmeVo.Enums.TemplateUsageTypes.WorkOrder))
 
         If Not Me._CaliberExpress Then
-            Me.clbUsageTypes.Items.Add(New ListItem("Delinquency Letter", AlmeVo.Enums.TemplateUsageTypes.DelinquencyLetter))
+            Me.clbUsageTypes.Items.Add(New ListItem("Delinquency Letter", AlmeVo.Enums.TemplateUsageTypes.Delinquency))
         End If
 
-        Me.clbUsageTypes.Items.Add(New ListItem("Miscellaneous Letter", AlmeVo.Enums.TemplateUsageTypes.MiscellaneousLetter))
-        Me.clbUsageTypes.Items.Add(New ListItem("Architectural Letter", AlmeVo.Enums.TemplateUsageTypes.ArchitecturalLetter))
+        Me.clbUsageTypes.Items.Add(New ListItem("Miscellaneous Letter", AlmeVo.Enums.TemplateUsageTypes.Miscellaneous))
+        Me.clbUsageTypes.Items.Add(New ListItem("Architectural Letter", AlmeVo.Enums.TemplateUsageTypes.Architectural))
 
         If Me._MaintenanceCompany Then
-            Me.clbUsageTypes.Items.Add(New ListItem("Maintenance Company Invoice", AlmeVo.Enums.TemplateUsageTypes.MaintenanceInvoice))
+            Me.clbUsageTypes.Items.Add(New ListItem("Maintenance Company Invoice", AlmeVo.Enums.TemplateUsageTypes.MaintenanceCompany))
         End If
 
         If Me._UseResaleDocs Then
-            Me.clbUsageTypes.Items.Add(New ListItem("Escrow Document", AlmeVo.Enums.TemplateUsageTypes.EscrowDoc))
+            Me.clbUsageTypes.Items.Add(New ListItem("Escrow Document", AlmeVo.Enums.TemplateUsageTypes.EscrowDocuments))
         End If
 
         'IMG-256

@@ -668,18 +668,14 @@ namespace APFunctions
             switch (ePaymentType)
             {
                 case AlmeVo.Enums.PaymentTypes.Check:
-                case AlmeVo.Enums.PaymentTypes.CheckManual:
-                case AlmeVo.Enums.PaymentTypes.CheckManualPrint:
+                case AlmeVo.Enums.PaymentTypes.ManualCheck:
                     sReturn = sReturn + "Check";
                     break;
-                case AlmeVo.Enums.PaymentTypes.Adjusted:
+                case AlmeVo.Enums.PaymentTypes.CreditMemoApplied:
                     sReturn = sReturn + "Credit Memo Applied";
                     break;
                 case AlmeVo.Enums.PaymentTypes.Online:
                     sReturn = sReturn + "On-Line Payment";
-                    break;
-                case AlmeVo.Enums.PaymentTypes.OnlineManual:
-                    sReturn = sReturn + "Manual Payment";
                     break;
                 case AlmeVo.Enums.PaymentTypes.Cash:
                     sReturn = sReturn + "Cash";
@@ -690,7 +686,7 @@ namespace APFunctions
                 case AlmeVo.Enums.PaymentTypes.CreditCard:
                     sReturn = sReturn + "Credit Card";
                     break;
-                case AlmeVo.Enums.PaymentTypes.CashierCheck:
+                case AlmeVo.Enums.PaymentTypes.CashiersCheck:
                     sReturn = sReturn + "Cashier's Check";
                     break;
                 case AlmeVo.Enums.PaymentTypes.PayPal:
@@ -1086,7 +1082,7 @@ namespace APFunctions
             for (int i = 0; i < oLineItems.Length; i++)
             {
                 // Lines are excluded here by ObjectState, not by the IsDeleted flag.
-                if (oLineItems[i].ObjectState != AlmeVo.Enums.ObjectStates.Delete)
+                if (oLineItems[i].ObjectState != AlmeVo.Enums.ObjectStates.Deleted)
                 {
                     if (oLineItems[i].ExpenseGLAccount == null)
                     {
@@ -1312,7 +1308,7 @@ namespace APFunctions
         private bool PaymentAmountIsPositive(Abstracts.AP.Payments.PaymentABS oPayment)
         {
             // Adjusted payments always pass this check.
-            if(oPayment.PaymentType == AlmeVo.Enums.PaymentTypes.Adjusted) { 
+            if(oPayment.PaymentType == AlmeVo.Enums.PaymentTypes.CreditMemoApplied) { 
                 return true;
             }
 
@@ -1364,13 +1360,13 @@ namespace APFunctions
             int ePTypeBinaryValue = 0;
             switch (ePaymentType)
             {
-                case AlmeVo.Enums.PaymentTypes.CentralDisbursement:
+                case AlmeVo.Enums.PaymentTypes.CentralDisbursing:
                     ePTypeBinaryValue = 512;
                     break;
-                case AlmeVo.Enums.PaymentTypes.CheckManual:
+                case AlmeVo.Enums.PaymentTypes.ManualCheck:
                     ePTypeBinaryValue = 1024;
                     break;
-                case AlmeVo.Enums.PaymentTypes.Other:
+                case AlmeVo.Enums.PaymentTypes.MutualPay:
                     ePTypeBinaryValue = 2048;
                     break;
                 case AlmeVo.Enums.PaymentTypes.Cash:
@@ -1385,7 +1381,7 @@ namespace APFunctions
                 case AlmeVo.Enums.PaymentTypes.CreditCard:
                     ePTypeBinaryValue = 8;
                     break;
-                case AlmeVo.Enums.PaymentTypes.CashierCheck:
+                case AlmeVo.Enums.PaymentTypes.CashiersCheck:
                     ePTypeBinaryValue = 16;
                     break;
                 case AlmeVo.Enums.PaymentTypes.PayPal:
@@ -1397,7 +1393,7 @@ namespace APFunctions
                 case AlmeVo.Enums.PaymentTypes.ACH:
                     ePTypeBinaryValue = 128;
                     break;
-                case AlmeVo.Enums.PaymentTypes.DebitCard:
+                case AlmeVo.Enums.PaymentTypes.SystemCredit:
                     ePTypeBinaryValue = 256;
                     break;
             }

@@ -16,21 +16,16 @@ using Abstracts.AP;
 using Abstracts.AR;
 using AlmeVo;
 using APUtilities.Models;
-using APBusiness.Models.Settings;
 using Abstracts.AP.Payments;
-using Caliber.Models.Payments;
 using AP_PaymentLibrary;
 using Abstracts.AP.Recurrence;
 using APBusiness.Models.Payments;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using Abstracts.GL;
-using Abstracts.AP.Reports;
-using Abstracts.AP.JasonResults;
 using Caliber.Exceptions;
 using Caliber.Models.Settings;
 using APEmptyClasses.Functions;
 using APBusiness.Models.Rental;
-using Abstracts.RTP;
 using CreateEmptyClass = APEmptyClasses.Functions.CreateEmptyClass;
 using Enums = APStatic.Enums;
 
@@ -1276,7 +1271,7 @@ namespace APFunctions
                     APPayee payee = new APPayee(dr);
 
                     //Only total admins are permitted to see other payee
-                    if (payee.PayeeType == ObjectTypes.Payable && payee.PayeeID == _AppConn.UserID)
+                    if (payee.PayeeType == ObjectTypes.User && payee.PayeeID == _AppConn.UserID)
                     {
                         // Role properties are loaded lazily, once per connection object, and
                         // cached on it for later calls.
@@ -1792,7 +1787,7 @@ namespace APFunctions
                             {
                                 oPayment.APBasis = (AccountingBasis)(int)dr["APBasis"];
                             }
-                            else { oPayment.APBasis = AccountingBasis.NA; }
+                            else { oPayment.APBasis = AccountingBasis.None; }
 
                             if (dr["CheckNumberSeries"] != DBNull.Value && int.Parse(dr["CheckNumberSeries"].ToString()) > 0)
                             {
@@ -1905,7 +1900,7 @@ namespace APFunctions
                         {
                             oPayment.APBasis = (AccountingBasis)(int)dr["APBasis"];
                         }
-                        else { oPayment.APBasis = AccountingBasis.NA; }
+                        else { oPayment.APBasis = AccountingBasis.None; }
 
                         if (dr["CheckNumberSeries"] != DBNull.Value && int.Parse(dr["CheckNumberSeries"].ToString()) > 0)
                         {

@@ -7,6 +7,7 @@ using Abstracts.AP.Payments;
 using APBusiness;
 using APData;
 using Caliber.Exceptions;
+using Recurrence = Abstracts.AP.Recurrence;
 namespace APFunctions
 {
 	public static class PaymentAmountFunctions
@@ -502,7 +503,7 @@ namespace APFunctions
 				List<APInvoiceAbs> oInvsForPaymentLinks = new List<APInvoiceAbs>();
 				// Credit memo payments link to every invoice. Other payment types link only to
 				// invoices with a non-negative amount.
-				if (oPayment.PaymentType == APPaymentTypeABS.CREDITMEM)
+				if (oPayment.PaymentType == AlmeVo.Enums.PaymentTypes.CreditMemoApplied)
 				{
 					oInvsForPaymentLinks.AddRange(oPayment.Invoices);
 				}

@@ -159,6 +159,39 @@ namespace DevExpress.Utils
         }
         public void AddImage(Image image) => Images.Add(image);
         public void AddImage(Image image, string name) => Images.Add(image, name);
+        /// <summary>Puts an image of the suite's library at index under the given key.</summary>
+        public void InsertGalleryImage(string key, string uri, Image image, int index) => Images.Insert(index, image, key);
+        public void BeginInit() { }
+        public void EndInit() { }
+    }
+
+    /// <summary>Serialized images of a DPIAwareImageCollection, in the same form as ImageCollectionStreamer.</summary>
+    [Serializable, TypeConverter(typeof(DPIAwareImageCollectionStreamerConverter))]
+    public class DPIAwareImageCollectionStreamer : ImageCollectionStreamer { }
+
+    public class DPIAwareImageCollectionStreamerConverter : TypeConverter
+    {
+        public override bool CanConvertFrom(ITypeDescriptorContext context, Type sourceType) => sourceType == typeof(byte[]) || base.CanConvertFrom(context, sourceType);
+        public override object ConvertFrom(ITypeDescriptorContext context, CultureInfo culture, object value)
+        {
+            if (!(value is byte[] b)) return base.ConvertFrom(context, culture, value);
+            var s = new DPIAwareImageCollectionStreamer();
+            s.Images.AddRange(ImageCollectionStreamer.FromBytes(b).Images);
+            return s;
+        }
+    }
+
+    /// <summary>An image collection whose images are kept for each screen scale; here one list.</summary>
+    public class DPIAwareImageCollection : Component, ISupportInitialize
+    {
+        public DPIAwareImageCollection() { }
+        public DPIAwareImageCollection(IContainer container) : this() { container?.Add(this); }
+        public Images Images { get; } = new Images();
+        public DPIAwareImageCollectionStreamer Stream
+        {
+            get { var s = new DPIAwareImageCollectionStreamer(); s.Images.AddRange(Images.InnerList); return s; }
+            set { Images.Clear(); if (value != null) foreach (var i in value.Images) Images.Add(i); }
+        }
         public void BeginInit() { }
         public void EndInit() { }
     }
@@ -172,6 +205,11 @@ namespace DevExpress.Utils
         public Image this[string key] { get { int i = keys.IndexOf(key); return i >= 0 ? InnerList[i] : null; } }
         public int Add(Image image) { InnerList.Add(image); keys.Add(""); return InnerList.Count - 1; }
         public int Add(Image image, string key) { InnerList.Add(image); keys.Add(key ?? ""); return InnerList.Count - 1; }
+        public void Insert(int index, Image image, string key)
+        {
+            index = Math.Max(0, Math.Min(index, InnerList.Count));
+            InnerList.Insert(index, image); keys.Insert(index, key ?? "");
+        }
         public void SetKeyName(int index, string name)
         {
             while (keys.Count <= index) { keys.Add(""); InnerList.Add(null); }

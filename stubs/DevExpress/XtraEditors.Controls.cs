@@ -174,6 +174,21 @@ namespace DevExpress.XtraEditors.Controls
     }
     public delegate void ItemCheckingEventHandler(object sender, ItemCheckingEventArgs e);
 
+    /// <summary>Items of a combo box editor.</summary>
+    public class ComboBoxItemCollection : CollectionBase
+    {
+        public object this[int index] { get => List[index]; set => List[index] = value; }
+        public int Add(object item) => List.Add(item);
+        public void AddRange(object[] items) { foreach (var i in items) List.Add(i); }
+        public void AddRange(System.Collections.ICollection items) { foreach (var i in items) List.Add(i); }
+        public void Insert(int index, object item) => List.Insert(index, item);
+        public void Remove(object item) => List.Remove(item);
+        public int IndexOf(object item) => List.IndexOf(item);
+        public bool Contains(object item) => List.Contains(item);
+        public void BeginUpdate() { }
+        public void EndUpdate() { }
+    }
+
     /// <summary>An item of a list box.</summary>
     public class ListBoxItem
     {

@@ -163,20 +163,9 @@ namespace DevExpress.XtraEditors.Repository
         internal void RaiseClosed(object s, ClosedEventArgs e) => Closed?.Invoke(s, e);
     }
 
-    /// <summary>Items of a combo box editor.</summary>
-    public class ComboBoxItemCollection : System.Collections.CollectionBase
-    {
-        public object this[int index] { get => List[index]; set => List[index] = value; }
-        public int Add(object item) => List.Add(item);
-        public void AddRange(object[] items) { foreach (var i in items) List.Add(i); }
-        public void AddRange(System.Collections.ICollection items) { foreach (var i in items) List.Add(i); }
-        public void Insert(int index, object item) => List.Insert(index, item);
-        public void Remove(object item) => List.Remove(item);
-        public int IndexOf(object item) => List.IndexOf(item);
-        public bool Contains(object item) => List.Contains(item);
-        public void BeginUpdate() { }
-        public void EndUpdate() { }
-    }
+    /// <summary>Items of a combo box editor (the collection of DevExpress.XtraEditors.Controls, under the name
+    /// that ControlsLib gives it).</summary>
+    public class ComboBoxItemCollection : DevExpress.XtraEditors.Controls.ComboBoxItemCollection { }
 
     public class RepositoryItemComboBox : RepositoryItemPopupBase
     {

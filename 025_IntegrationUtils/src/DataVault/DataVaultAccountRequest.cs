@@ -37,7 +37,7 @@ namespace IntegrationUtils.DataVault
             mTALBEROCompanySecret = "";
             mLocalDT = new CaliberData.Data(cnstring,url,ct);
             // This connection has no connection string; only the bank calls go through it.
-            mLocalWSDT = new CaliberData.Data("", url, AlmeVo.Enums.ConnectionTypes.AzureWsUrl);
+            mLocalWSDT = new CaliberData.Data("", url, AlmeVo.Enums.ConnectionTypes.WebServiceOnly);
             mLocalUsr = new SharedObjects.Usr();
             mLocalUsr.Username = username;
             mLocalUsr.Password = pass;
@@ -156,7 +156,7 @@ namespace IntegrationUtils.DataVault
                 }
 
                 string sData = xmlResult.XmlB64;
-                if (!mLocalWSDT.SubmitNewTALBEROAccountRequest(referenceid.ToString(), sData, mTALBEROCompanyID, mTALBEROCompanySecret, mbTest, ref ermsg))
+                if (!(bool)mLocalWSDT.SubmitNewTALBEROAccountRequest(referenceid.ToString(), sData, mTALBEROCompanyID, mTALBEROCompanySecret, mbTest, ref ermsg))
                 {
                     return false;
                 }
@@ -348,7 +348,7 @@ namespace IntegrationUtils.DataVault
                 System.IO.FileInfo info = new System.IO.FileInfo(filepath);
                 sfilename = info.Name;
                 string sfiledata = Convert.ToBase64String(System.IO.File.ReadAllBytes(filepath));
-                if(!mLocalWSDT.UploadTALBEROSigCard(referenceID.ToString(), sfiledata, sfilename, mTALBEROCompanyID, mTALBEROCompanySecret, mbTest, ref ermsg))
+                if(!(bool)mLocalWSDT.UploadTALBEROSigCard(referenceID.ToString(), sfiledata, sfilename, mTALBEROCompanyID, mTALBEROCompanySecret, mbTest, ref ermsg))
                 {
                     return false;
                 }

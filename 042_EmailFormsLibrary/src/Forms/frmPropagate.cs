@@ -7,7 +7,7 @@ using DevExpress.XtraEditors;
 using DevExpress.XtraEditors.Controls;
 using CaliberData;
 using SharedObjects;
-using EmailLibrary.Email;
+using static EmailLibrary.Email;
 using EmailLibrary.Classes;
 
 namespace EmailFormsLibrary.Forms

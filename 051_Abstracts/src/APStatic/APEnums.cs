@@ -95,7 +95,81 @@ namespace APStatic.Enums
             reverseOnHold,
             reserveError,
             reserveBatch,
-            reversePartialAdvancedApprove
+            reversePartialAdvancedApprove,
+
+            // actions of the approval types, payment and posting (each with its reversal where one is undone)
+            AutomaticApproval = 120,
+            AutomaticApprovalReverse,
+            ManualApproval,
+            ManualApprovalReverse,
+            CentralApproval,
+            CentralApprovalReverse,
+            PreApproval,
+            PreApprovalReverse,
+            Approval,
+            ApprovalReverse,
+            Post,
+            PostReverse,
+            ReadyToPayReverse,
+            StageComplete,
+            StageApproved,
+            StagePosted,
+            StageUnposted,
+            UnPost,
+            Unrejected,
+            Resubmit,
+            Valid,
+            ViewedOnly,
+            VoidPayment,
+            Paid,
+            FullPayment,
+            MarkForPayment,
+            NotReadyToPay,
+            Payment_Created,
+            APPaymentStarted,
+            APPaymentApproved,
+            AutoPayApproval,
+            Accept,
+            AccountingReview,
+            ActionOnHold,
+            ActionReleased,
+            CCApprove,
+            CFOApprove,
+            FinalAuthorize,
+            ChartAction,
+            ExpenseReversal,
+            LineItemReclassed,
+            Notes,
+            Paper,
+            ProcessStarted,
+            ReverseProcessStarted,
+            ProcessType1Approved,
+            ReverseProcessType1,
+            ProcessType2Approved,
+            ReverseProcessType2,
+            Routed,
+            ReverseRouted,
+            ReverseApproved,
+            ReverseDenied,
+            GrantedPermissionToRouteButPermissionIsStillRequired,
+            ReverseGrantedPermission,
+            WorkFlow_Approve,
+            WorkFlow_Comment,
+            WorkFlow_ReadyToPay,
+
+            // other names of the actions above
+            Received = RECEIVED_TO_ROUTE,
+            PostToGL = POSTED_TO_GL,
+            Posted = POSTED_TO_GL,
+            ReadyToPay = READY_TO_PAY,
+            InvoicePaid = INVOICE_PAID,
+            EmailSent = EMAIL_SENT,
+            Denied = DENIED_PROCESS,
+            Approve = Approved,
+            Reject = Rejected,
+            VoidInvoice = Void,
+            Override = Overridden,
+            Create = Created
         }
 
         /// <summary>The kind of a workflow stage (the step an invoice passes).</summary>
@@ -113,7 +187,44 @@ namespace APStatic.Enums
             ReadyToPay,
             Rejected,
             /// <summary>The ready to pay stage: the same stage type as ReadyToPay.</summary>
-            ReadyToPayStage = ReadyToPay
+            ReadyToPayStage = ReadyToPay,
+
+            // approval kinds and the stages of the newer processes
+            Automatic = 20,
+            Manual,
+            CentralApproval,
+            OwnerApproval,
+            SpecialCommittee,
+            APFlexibleAssigner,
+            APManager,
+            APPayment,
+            Approve,
+            Approver,
+            AssignApprover,
+            AssignClosure,
+            ChartAcct,
+            CheckRequest,
+            Creator,
+            Expensed,
+            FinalApprover,
+            Posting_Expenses,
+            Processor,
+            WF_StageType_Entry,
+
+            // other names of the stages above
+            Receive = Received,
+            Receiving = Received,
+            Validation = Validated,
+            PostToGL = PostedToGL,
+            APApproval = APApproveable,
+            FinalApproval = APApproveable,
+            Manager = MgrApproveable,
+            MgrApproval = MgrApproveable,
+            ManagerApproval = MgrApproveable,
+            Board = BoardApproveable,
+            BoardApproval = BoardApproveable,
+            ReadyForAPToPay = ReadyToPay,
+            Rejection = Rejected
         }
 
         /// <summary>How a stage stands in a process.</summary>
@@ -127,14 +238,46 @@ namespace APStatic.Enums
         /// <summary>Statuses an invoice can hold besides its workflow stages.</summary>
         public enum APStatus
         {
-            OnHold = 0
+            OnHold = 0,
+            UnPaid,
+            PartiallyPaid,
+            FullyPaid,
+            Overpaid,
+            UnPosted,
+            Void,
+            Rejected,
+            Denied,
+            Draft,
+            HalfHold,
+            NeedsApproval,
+            NeedsManualApproval,
+            NeedsCentral,
+            ApprovedAutomatic,
+            ApprovedManual,
+            ApprovedCentral,
+            ApprovalAwaitingPre,
+            ApprovingAwaitingPre,
+            CodingAwaitingPre,
+            ReadyToPayAwaitingPre,
+            AwaitingApproval,
+            PendingApproval,
+            ApprovalComplete,
+            ApprovalCompletedDenied,
+            ApprovedByCreator,
+            NotApprovedByCreator,
+            ApprovedByProcessor,
+            NotApprovedByProcessor,
+            ProcessStarted,
+            Unpaid = UnPaid,
+            Voided = Void
         }
 
         /// <summary>Who rejected an invoice (RejectedByRefType column).</summary>
         public enum RejectedBy
         {
             Unknown = 0,
-            Administrator
+            Administrator,
+            SoftwareSystem
         }
 
         /// <summary>
