@@ -70,6 +70,8 @@ Public Class Enums
     Public Enum APAutomationDate
         CurrentDate = 0
         InvoiceDate = 1
+        ' Names the Common_Objects files use that no member above stands for.
+        Disabled = 2
     End Enum
 
     Public Enum APPartnerProviders
@@ -173,6 +175,14 @@ Public Class Enums
         WebsterBank = 7
         BankUnited = 8
         Heritage = 9
+        ' Names the Common_Objects files use that no member above stands for.
+        AnchorageAPI = 10
+        BankVoyant = 11
+        BankedTransactions = 12
+        IberiabankAPI = 13
+        Integrated = 14
+        MOO = 15
+        pentegra = 16
     End Enum
 
     Public Enum AdvancedIntegrationCredentialTypes
@@ -462,6 +472,9 @@ Public Class Enums
         Silver_Gate_Bank = 8
         Union_Bank = 9
         US_Bank = 10
+        ' Names the Common_Objects files use that no member above stands for.
+        Columbia_Core_Solutions = 11
+        Not_Set = 12
     End Enum
 
     ''' <summary>
@@ -501,6 +514,9 @@ Public Class Enums
         Commercial
         Timeshare
         CompanyManagement
+        ' Names the Common_Objects files use that no member above stands for.
+        CorporateAcct
+        PropertyMaxx
     End Enum
 
     ''' <summary>
@@ -681,6 +697,15 @@ Public Class Enums
         SouthDataCouponQrCode
         SouthDataStatementsQrCode
         SouthDataStatementAlternateQrCode
+        ' Names the Common_Objects files use that no member above stands for.
+        DoItYourself
+        Earn
+        OverrideGMessage
+        Rebate
+        Redeem
+        RedeemRad
+        RedeemSnap
+        SocialLike
     End Enum
 
     ''' <summary>
@@ -695,6 +720,8 @@ Public Class Enums
         [Date]
         Time
         [Boolean]
+        ' Names the Common_Objects files use that no member above stands for.
+        cfNone
     End Enum
 
     ''' <summary>
@@ -726,6 +753,9 @@ Public Class Enums
         CaliberExpressCB = ASP_Express
         CaliberOnPremise = Enterprise_Full
         CaliberExpressOnPremise = Enterprise_Express
+        ' Names the Common_Objects files use that no member above stands for.
+        ClientPortal_Contact
+        ClientPortal_Member
     End Enum
 
     ''' <summary>
@@ -821,6 +851,8 @@ Public Class Enums
     Public Enum DelinquencyAmountCalculationTypes
         OpenDelinquentAmount = 0
         TotalOpenAmount = 1
+        ' Names the Common_Objects files use that no member above stands for.
+        Fixed = 2
     End Enum
 
     Public Enum DelinquencyEditModes
@@ -851,6 +883,9 @@ Public Class Enums
         Standard = 0
         Certified = 1
         Both = 2
+        ' Names the Common_Objects files use that no member above stands for.
+        LetterFromCorpToOwner = 3
+        NA = 4
     End Enum
 
     Public Enum DelinquencyStatuses
@@ -957,6 +992,8 @@ Public Class Enums
         ''' The only member is 1, so an uninitialised value (0) has no name.
         ''' </summary>
         AlertOffCount = 1
+        ' Names the Common_Objects files use that no member above stands for.
+        Debug = 2
     End Enum
 
     Public Enum ErrorMessageTypes
@@ -970,6 +1007,9 @@ Public Class Enums
     Public Enum ExceptionTypes
         [Delinquency]
         [Billing]
+        ' Names the Common_Objects files use that no member above stands for.
+        Suspend
+        [nothing]
     End Enum
 
     Public Enum FTPEncryptionTypes
@@ -1004,6 +1044,8 @@ Public Class Enums
         SemiAnnually = 2
         Annually = 3
         Daily = 4
+        ' Names the Common_Objects files use that no member above stands for.
+        Triannualy = 5
     End Enum
 
     Public Enum GLHistoryOptions
@@ -1234,6 +1276,9 @@ Public Class Enums
         ChangedDeadline
         ReprintedWorkOrder
         Deleted
+        ' Names the Common_Objects files use that no member above stands for.
+        Letter
+        Permit
     End Enum
 
     ''' <summary>
@@ -1262,6 +1307,8 @@ Public Class Enums
         CommonArea
         Asset
         SubGroup
+        ' Names the Common_Objects files use that no member above stands for.
+        Building
     End Enum
 
     Public Enum MaritalStatuses
@@ -1456,6 +1503,9 @@ Public Class Enums
         Tenant
         Loan
         ContactList
+        ' Names the Common_Objects files use that no member above stands for.
+        MgmtCoContactDirListing
+        MgmtCoContactOffListing
     End Enum
 
 
@@ -1634,11 +1684,21 @@ Public Class Enums
         WebsterBank = 9
         CaliberDefaultExpanded = 10
         BankUnited = 11
+        ' Names the Common_Objects files use that no member above stands for.
+        CalBELAlt = 12
+        CalBELExtended = 13
+        Columbia = 14
+        CommunityAssociationBank = 15
+        FirstCitizens = 16
+        SmartStreet = 17
     End Enum
 
     Public Enum PostingCodeTypes
         Charge = 0
         Credit = 1
+        ' Names the Common_Objects files use that no member above stands for.
+        AR = 2
+        GL = 3
     End Enum
 
     Public Enum PrePopulateTypes
@@ -1701,6 +1761,8 @@ Public Class Enums
         ''' </summary>
         Statement = 1000
         Coupon = 10000
+        ' Names the Common_Objects files use that no member above stands for.
+        SDNP = 10001
     End Enum
 
     ''' <summary>
@@ -1928,6 +1990,8 @@ Public Class Enums
         BDCRbyCCWDParams
         ModArb
         AROldAgingByPFTCWDParams
+        ' Names the Common_Objects files use that no member above stands for.
+        CitySreets
     End Enum
 
     Public Enum ReportsToolboxTypes
@@ -1943,6 +2007,8 @@ Public Class Enums
         Web
         Owner
         Occupant
+        ' Names the Common_Objects files use that no member above stands for.
+        [None]
     End Enum
 
     ''' <summary>
@@ -1966,6 +2032,8 @@ Public Class Enums
         None = 0
         All = 1
         MostRecent = 2
+        ' Names the Common_Objects files use that no member above stands for.
+        PDF = 3
     End Enum
 
     Public Enum ScanLineTypes
@@ -2133,6 +2201,15 @@ Public Class Enums
         ChargebackClientId
         ChargebackBankId
         AutoBankInt_Chargebacks_Process
+        ' Names the Common_Objects files use that no member above stands for.
+        ABIPPRequireValidForAutoRec
+        Document
+        EmailNoteUponProcessing
+        qbFTPHost
+        qbFTPPassword
+        qbFTPPort
+        qbFTPUsername
+        qbUseSFTP
     End Enum
 
     ''' <summary>
@@ -2275,6 +2352,8 @@ Public Class Enums
         MaintenanceCompany
         EscrowDocuments
         ReportCoverSheet
+        ' Names the Common_Objects files use that no member above stands for.
+        Move
     End Enum
 
     Public Enum Ten99Types
@@ -2320,6 +2399,9 @@ Public Class Enums
         AutoFines = 7
         RentalAPCharge = 8
         CorporateAccounting = 9
+        ' Names the Common_Objects files use that no member above stands for.
+        INVOICE = 10
+        Internal = 11
     End Enum
 
 
@@ -2329,6 +2411,8 @@ Public Class Enums
         Receipt
         Check
         Transfer
+        ' Names the Common_Objects files use that no member above stands for.
+        BillPayment
     End Enum
 
     Public Enum UserSettingTypes
@@ -2357,6 +2441,8 @@ Public Class Enums
         None
         Fine
         Hearing
+        ' Names the Common_Objects files use that no member above stands for.
+        Document
     End Enum
 
     ''' <summary>
@@ -2381,6 +2467,8 @@ Public Class Enums
         ReprintedLetter
         Deleted
         LetterHeldForDelinquency
+        ' Names the Common_Objects files use that no member above stands for.
+        Status_All_Vehicles_Immobilize
     End Enum
 
     ''' <summary>
@@ -2460,6 +2548,8 @@ Public Class Enums
         AutoWithGroupCodePrefix
         AutoWithNoPrefix
         Manual
+        ' Names the Common_Objects files use that no member above stands for.
+        Modulus11
     End Enum
 
 #Region " Delinquency constants "
@@ -2472,5 +2562,21 @@ Public Class Enums
     End Enum
 
 #End Region
+
+    ''' <summary>Integration partners looked up by id (GetIntegrationPartner).</summary>
+    Public Enum IntegrationPartners
+        IberiaBank = 1
+        Cbsi
+        EWB
+        Foundation
+        FrontlineAPI
+        JPMorgan
+        Sterling
+    End Enum
+
+    ''' <summary>Cost center ids that stand for a rule, not a cost center: ClientCC_UseGroup takes the group's.</summary>
+    Public Enum CostCenterSpecialValues
+        ClientCC_UseGroup = -2
+    End Enum
 
 End Class

@@ -137,7 +137,7 @@ namespace APCheckPrinting
 
             // Non-check payment types show a label in place of the check number. Since IsNumbers
             // fails for these labels, they also get no MICR line.
-            if ((int)ptType == (int)AlmeVo.Enums.PaymentTypes.Manually_Processed)
+            if ((int)ptType == (int)AlmeVo.Enums.PaymentTypes.ManualCheck)
             {
                 _CheckNumber = "";
             }
@@ -145,15 +145,15 @@ namespace APCheckPrinting
             {
                 _CheckNumber = "";
             }
-            else if ((int)ptType == (int)AlmeVo.Enums.PaymentTypes.Non_Cash_Adjustment)
+            else if ((int)ptType == (int)AlmeVo.Enums.PaymentTypes.CreditMemoApplied)
             {
                 _CheckNumber = "Credit Memo Applied";
             }
-            else if ((int)ptType == (int)AlmeVo.Enums.PaymentTypes.NotSet)
+            else if ((int)ptType == (int)AlmeVo.Enums.PaymentTypes.TBD)
             {
                 _CheckNumber = "";
             }
-            else if ((int)ptType == (int)AlmeVo.Enums.PaymentTypes.OnLine)
+            else if ((int)ptType == (int)AlmeVo.Enums.PaymentTypes.Online)
             {
                 _CheckNumber = "On-Line";
             }
@@ -161,7 +161,7 @@ namespace APCheckPrinting
             {
                 _CheckNumber = "ACH";
             }
-            else if ((int)ptType == (int)AlmeVo.Enums.PaymentTypes.APIProcessed)
+            else if ((int)ptType == (int)AlmeVo.Enums.PaymentTypes.API)
             {
                 _CheckNumber = "API";
             }
@@ -169,15 +169,15 @@ namespace APCheckPrinting
             {
                 _CheckNumber = "Cash";
             }
-            else if ((int)ptType == (int)AlmeVo.Enums.PaymentTypes.Cashiers_Check)
+            else if ((int)ptType == (int)AlmeVo.Enums.PaymentTypes.CashiersCheck)
             {
                 _CheckNumber = "Cashiers Check";
             }
-            else if ((int)ptType == (int)AlmeVo.Enums.PaymentTypes.Credit_Card)
+            else if ((int)ptType == (int)AlmeVo.Enums.PaymentTypes.CreditCard)
             {
                 _CheckNumber = "Credit Card";
             }
-            else if ((int)ptType == (int)AlmeVo.Enums.PaymentTypes.Money_Order)
+            else if ((int)ptType == (int)AlmeVo.Enums.PaymentTypes.MoneyOrder)
             {
                 _CheckNumber = "Money Order";
             }
@@ -185,7 +185,7 @@ namespace APCheckPrinting
             {
                 _CheckNumber = "PayPal";
             }
-            else if ((int)ptType == (int)AlmeVo.Enums.PaymentTypes.Wire_Transfer)
+            else if ((int)ptType == (int)AlmeVo.Enums.PaymentTypes.WireTransfer)
             {
                 _CheckNumber = "Wire Transfer";
             }
@@ -630,7 +630,7 @@ namespace APCheckPrinting
                 var withBlock = _curBank;
                 if (withBlock != null)
                 {
-                    if (withBlock.BankFormatID == AlmeVo.Enums.BankFormatTypes.Nonfederal)
+                    if (withBlock.BankFormatID == (int)AlmeVo.Enums.BankFormatTypes.UnitedStates)
                     {
                         // Stripping the spaces undoes the 12-character left padding, so a short
                         // account comes out shorter than 12 here. The padding formula below makes
@@ -652,7 +652,7 @@ namespace APCheckPrinting
                     }
                     else
                     {
-                        // For every format other than Nonfederal, dashes in the account and
+                        // For every format other than UnitedStates, dashes in the account and
                         // routing numbers are written as "D" in the MICR string rather than
                         // removed.
                         acctNum = acctNum.Replace("-", "D").Replace(" ", "");
@@ -706,7 +706,7 @@ namespace APCheckPrinting
             {
                 bFileSaved = CData().DownloadObject(ref stuArray, "Employees", "EmployeeID", "Signature", ref SignerID, ref errLocation);
             }
-            else if (SignerType == AlmeVo.Enums.SignerTypes.Contact)
+            else if (SignerType == AlmeVo.Enums.SignerTypes.ClientContact)
             {
                 bFileSaved = CData().DownloadObject(ref stuArray, "ClientContacts", "ClientContactID", "Signature", ref SignerID, ref errLocation);
             }

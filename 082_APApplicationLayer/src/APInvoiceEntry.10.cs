@@ -7,7 +7,7 @@ using Abstracts.AP.Payments;
 using APFunctions;
 using APUtilities.Models;
 using Caliber.Exceptions;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using Abstracts.General;
 using Abstracts.GL;
 using LoggingService;

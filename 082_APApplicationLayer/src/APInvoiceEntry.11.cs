@@ -1,6 +1,5 @@
 using APBusiness;
 using GLFunctions.Exceptions;
-using GLEmptyClasses;
 using System.Diagnostics;
 using System.Linq;
 using Caliber.Exceptions;
@@ -13,7 +12,7 @@ using Abstracts.AP;
 using Abstracts.General;
 using Abstracts.AP.Payments;
 using APFunctions;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using APStatic.Enums;
 using LoggingService;
 using System.Reflection;

@@ -6,7 +6,7 @@ using APFunctions;
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using AlmeVo;
 using WorkFlowActionTypes = APStatic.Enums.APEnums.WorkFlowActionTypes;
 

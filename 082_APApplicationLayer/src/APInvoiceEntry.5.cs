@@ -13,7 +13,7 @@ using Abstracts.AR;
 using Abstracts.General;
 using Abstracts.GL;
 
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 
 using APBusiness;
 using APEmptyClasses.Functions;

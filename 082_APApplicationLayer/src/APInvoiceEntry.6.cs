@@ -14,7 +14,7 @@ using Abstracts.General;
 using Caliber.Exceptions;
 using APBusiness.Functions;
 using Caliber.Models.Settings;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using LoggingService;
 using static APStatic.Enums.APEnums;
 

@@ -4,7 +4,6 @@ using System.Diagnostics;
 using System.Linq;
 using System.Reflection;
 
-using APConstants;
 using APEmptyClasses;
 using APFunctions;
 using APStatic;
@@ -17,29 +16,22 @@ using Abstracts.GL;
 using Abstracts.General;
 using APUtilities.Models;
 
-using Caliber.Attributes;
 using Caliber.Exceptions;
 using Caliber.Models;
 
-using Calibre.Constants.Numbers;
 
 using GLEmtpyClasses;
 using GLFunctions;
 using GLFunctions.Exceptions;
 
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 
-using Service.Models.AP.NewInvoice;
 
 
 namespace APApplicationLayer
 {
     public partial class APInvoiceEntry
     {
-        public UserConnectionABS APConn;
-        public List<DisplayObj> PaymentTypes { get; set; }
-        public List<PaymentABS> Payments { get; set; }
-        public APInvoiceAbs Invoice { get; set; }
 
 
         #region Validation Errors

@@ -4,7 +4,6 @@ using System.Linq;
 using System.Xml.Serialization;
 using System.Diagnostics;
 using Abstracts.AP;
-using APBusiness.AP;
 using Abstracts;
 using AlmeVo;
 using Caliber.Exceptions;
@@ -12,10 +11,7 @@ using Abstracts.GL;
 using LoggingService;
 using Abstracts.AP.Payments;
 using APFunctions;
-using Abstracts.Eventing.General;
 using Abstracts.General;
-using Caliber.Models.Enumerations;
-using Extensions.CollectionsExtensions;
 
 namespace APApplicationLayer
 {

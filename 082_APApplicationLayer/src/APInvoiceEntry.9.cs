@@ -1,7 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using APFunctions;
 using System.Data.Common;
 using System.Data.SqlClient;

@@ -24,7 +24,7 @@ using Caliber.Models.General;
 using GLEmtpyClasses;
 using GLFunctions;
 
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 
 using LoggingService;
 

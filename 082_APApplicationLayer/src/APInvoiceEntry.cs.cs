@@ -2,21 +2,18 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using System.Data;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using APStatic.Enums;
 using APStatic;
 using APBusiness;
-using GLEmptyClasses.EmptyClasses;
 
 using APEmptyClasses;
 
 using Abstracts;
 using Abstracts.General;
-using Abstracts.Collections;
 using Abstracts.AP;
 using Abstracts.AP.Payments;
 using APFunctions;
-using Abstracts.Insurance;
 
 namespace APApplicationLayer
 {

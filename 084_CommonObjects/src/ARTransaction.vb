@@ -960,7 +960,7 @@ Imports LoggingService
                 If Not mPostingCode Is Nothing Then
                     ' Only non-reversal charges apply their payments here. Refunds take the branch
                     ' below, and other codes apply nothing.
-                    If mPostingCode.Type = AlmeVo.Enums.PostingCodeTypes.RecordCharge And mReversalID = 0 Then
+                    If mPostingCode.Type = AlmeVo.Enums.PostingCodeTypes.Charge And mReversalID = 0 Then
                         For Each ap As AppliedPayment In mAppliedPayments
                             Dim dAcctID As Integer
                             Dim cAcctID As Integer

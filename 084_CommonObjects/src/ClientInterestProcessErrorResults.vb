@@ -35,8 +35,8 @@ Public Class ClientInterestProcessErrorResults
     Public Sub MarkMissingPostingCode(clientId As Integer)
         ' Adds at most one missing-posting-code error per client. Client ID 0 is ignored, so it
         ' never gets this error.
-        If clientId <> 0 AndAlso Not Errors.Exists(Function(res) res.Type = InterestProcessErrorTypes.MissingPostingCode And res.ClientID = clientId) Then
-            AddError(InterestProcessErrorTypes.MissingPostingCode, clientId, "No Posting Code selected for Interest Process.")
+        If clientId <> 0 AndAlso Not Errors.Exists(Function(res) res.Type = InterestProcessErrorTypes.PostingCode And res.ClientID = clientId) Then
+            AddError(InterestProcessErrorTypes.PostingCode, clientId, "No Posting Code selected for Interest Process.")
         End If
     End Sub
 End Class

@@ -22,7 +22,7 @@ Public Class frmAPPSchedulerSettings
 
         ' For the listed server URLs, the hourly and minutely interval types are left out of the
         ' list.
-        If Globals.DT.ConnectionType = Enums.ConnectionTypes.Server Then
+        If Globals.DT.ConnectionType = Enums.ConnectionTypes.WebServiceOnly Then
             If (Globals.DT.URL.ToLower.Contains("asp.hostone.example")) Or
                 (Globals.DT.URL.ToLower.Contains("asp.hosttwo.example")) Or
                 (Globals.DT.URL.ToLower.Contains("hostthree.example")) Then

@@ -28,6 +28,24 @@ namespace DevExpress.XtraBars
     }
     public delegate void ItemClickEventHandler(object sender, ItemClickEventArgs e);
 
+    public class QueryShowPopupMenuEventArgs : CancelEventArgs
+    {
+        public QueryShowPopupMenuEventArgs(PopupMenu menu, Control control, Point position) { Menu = menu; Control = control; Position = position; }
+        public PopupMenu Menu { get; }
+        public Control Control { get; }
+        public Point Position { get; }
+    }
+    public delegate void QueryShowPopupMenuEventHandler(object sender, QueryShowPopupMenuEventArgs e);
+
+    /// <summary>Appearances of a bar item in its states.</summary>
+    public class BarItemAppearances
+    {
+        public AppearanceObject Normal { get; } = new AppearanceObject();
+        public AppearanceObject Hovered { get; } = new AppearanceObject();
+        public AppearanceObject Pressed { get; } = new AppearanceObject();
+        public AppearanceObject Disabled { get; } = new AppearanceObject();
+    }
+
     /// <summary>A strip area at one side of the manager's form that holds bars.</summary>
     public class BarDockControl : Panel
     {
@@ -38,6 +56,19 @@ namespace DevExpress.XtraBars
     public class BarDockControls : IEnumerable<BarDockControl>
     {
         internal readonly List<BarDockControl> list = new List<BarDockControl>();
+        bool madeByManager = true;
+        /// <summary>A form's designer adds its own four dock controls; they take the place of the ones the
+        /// manager made.</summary>
+        public void Add(BarDockControl control)
+        {
+            if (madeByManager)
+            {
+                foreach (var d in list) d.Parent?.Controls.Remove(d);
+                list.Clear();
+                madeByManager = false;
+            }
+            if (control != null && !list.Contains(control)) list.Add(control);
+        }
         public int Count => list.Count;
         public BarDockControl this[int index] => list[index];
         public BarDockControl this[BarDockStyle dock] => list.FirstOrDefault(d => d.Dock == ToDock(dock));
@@ -90,6 +121,33 @@ namespace DevExpress.XtraBars
         public void ForceInitialize() { }
         public void ForceLinkCreate() { }
         public int GetNewItemId() => ++MaxItemId;
+        /// <summary>Raised before a context menu set by SetPopupContextMenu opens; Cancel keeps it closed.</summary>
+        public event QueryShowPopupMenuEventHandler QueryShowPopupMenu;
+        readonly Dictionary<Control, PopupMenu> contextMenus = new Dictionary<Control, PopupMenu>();
+        /// <summary>A right-click on the control (or a control inside it) opens the menu at the cursor.</summary>
+        public void SetPopupContextMenu(Control control, PopupMenu menu)
+        {
+            if (control == null) return;
+            bool hooked = contextMenus.ContainsKey(control);
+            if (menu == null) { contextMenus.Remove(control); return; }
+            contextMenus[control] = menu;
+            if (hooked) return;
+            void hook(Control c)
+            {
+                c.MouseUp += (s, e) => { if (e.Button == MouseButtons.Right) ShowContextMenu(control, Control.MousePosition); };
+                foreach (Control child in c.Controls) hook(child);
+            }
+            hook(control);
+        }
+        public PopupMenu GetPopupContextMenu(Control control) => control != null && contextMenus.TryGetValue(control, out var m) ? m : null;
+        internal void ShowContextMenu(Control control, Point screenPoint)
+        {
+            var menu = GetPopupContextMenu(control);
+            if (menu == null) return;
+            var e = new QueryShowPopupMenuEventArgs(menu, control, screenPoint);
+            QueryShowPopupMenu?.Invoke(this, e);
+            if (!e.Cancel) menu.ShowPopup(screenPoint);
+        }
     }
 
     public class Bars : CollectionBase, IEnumerable<Bar>
@@ -250,6 +308,7 @@ namespace DevExpress.XtraBars
         public string Name { get; set; } = "";
         public object Tag { get; set; }
         public BarItemImageOptions ImageOptions { get; }
+        public BarItemAppearances ItemAppearance { get; } = new BarItemAppearances();
         public ImageUri ImageUri { get; } = new ImageUri();
         public BarItemLinkAlignment Alignment { get; set; }
         public BarItemPaintStyle PaintStyle { get; set; }
@@ -410,11 +469,16 @@ namespace DevExpress.XtraBars
     }
 
     /// <summary>A context menu of bar items, shown as a WinForms ContextMenuStrip.</summary>
-    public class PopupMenu : Component
+    public class PopupMenu : Component, ISupportInitialize
     {
         public PopupMenu() { }
         public PopupMenu(IContainer container) : this() { container?.Add(this); }
         public BarManager Manager { get; set; }
+        public string Name { get; set; } = "";
+        /// <summary>The least width of the opened menu, in pixels.</summary>
+        public int MinWidth { get; set; }
+        public void BeginInit() { }
+        public void EndInit() { }
         public List<BarItem> Items { get; } = new List<BarItem>();
         public LinksInfo LinksPersistInfo { get; } = new LinksInfo();
         public event CancelEventHandler BeforePopup;
@@ -425,10 +489,11 @@ namespace DevExpress.XtraBars
         {
             var c = new CancelEventArgs(); BeforePopup?.Invoke(this, c);
             if (c.Cancel) return;
-            var menu = new ContextMenuStrip();
+            var menu = new ContextMenuStrip { MinimumSize = new Size(MinWidth, 0) };
             foreach (var i in Items.Concat(LinksPersistInfo.Select(p => p.Item)).Distinct())
             {
                 var mi = new ToolStripMenuItem(i.Caption, i.Glyph) { Enabled = i.Enabled, Visible = i.Visibility != BarItemVisibility.Never };
+                if (i.ItemAppearance.Normal.Options.UseFont && i.ItemAppearance.Normal.Font != null) mi.Font = i.ItemAppearance.Normal.Font;
                 var item = i;
                 mi.Click += (s, e) => item.PerformClick();
                 menu.Items.Add(mi);

@@ -283,6 +283,8 @@ namespace DevExpress.XtraEditors.Repository
         public RepositoryItemCheckEdit() { }
         public override string EditorTypeName => "CheckEdit";
         public string Caption { get => caption; set { caption = value ?? ""; OnPropertiesChanged(); } }
+        /// <summary>Kept as set; the editor keeps the size its designer gives it.</summary>
+        public bool AutoWidth { get; set; }
         public object ValueChecked { get; set; } = true;
         public object ValueUnchecked { get; set; } = false;
         public object ValueGrayed { get; set; }

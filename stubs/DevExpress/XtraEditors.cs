@@ -767,6 +767,10 @@ namespace DevExpress.XtraEditors
     /// <summary>A user control of the suite; a WinForms UserControl.</summary>
     public class XtraUserControl : UserControl
     {
+        public XtraUserControl()
+        {
+            Appearance.Changed += (s, e) => { if (Appearance.Options.UseBackColor) BackColor = Appearance.BackColor; };
+        }
         public LookAndFeel.UserLookAndFeel LookAndFeel { get; } = new LookAndFeel.UserLookAndFeel(null);
         public AppearanceObject Appearance { get; } = new AppearanceObject();
     }
@@ -824,11 +828,20 @@ namespace DevExpress.XtraEditors
             {
                 if (syncing) return;
                 var item = Items[e.Index];
+                if (!item.Enabled) { e.NewValue = e.CurrentValue; return; }
                 syncing = true;
                 try { item.CheckState = e.NewValue; } finally { syncing = false; }
                 OnItemCheck(new ItemCheckEventArgs(e.Index, e.NewValue));
             };
             box.SelectedIndexChanged += (s, e) => OnSelectedIndexChanged(EventArgs.Empty);
+            box.FormattingEnabled = true;
+            box.Format += (s, e) =>
+            {
+                if (CustomItemDisplayText == null || !(e.ListItem is CheckedListBoxItem i)) return;
+                var a = new CustomItemDisplayTextEventArgs(i, i.Value, Convert.ToString(e.Value));
+                CustomItemDisplayText(this, a);
+                e.Value = a.DisplayText;
+            };
             box.Click += (s, e) => OnClick(e);
             box.DoubleClick += (s, e) => OnDoubleClick(e);
             box.KeyDown += (s, e) => OnKeyDown(e);
@@ -839,6 +852,8 @@ namespace DevExpress.XtraEditors
         public event ItemCheckEventHandler ItemCheck;
         public event ItemCheckingEventHandler ItemChecking;
         public event EventHandler SelectedIndexChanged;
+        /// <summary>Raised for each item's text as it is shown; the handler may replace DisplayText.</summary>
+        public event CustomItemDisplayTextEventHandler CustomItemDisplayText;
         /// <summary>Raised as each item is drawn; the handler may change the item's Appearance (font, colours).</summary>
         public event ListBoxDrawItemEventHandler DrawItem;
         /// <summary>The list box that raises DrawItem and draws the item with the appearance the handler left.</summary>
@@ -942,4 +957,31 @@ namespace DevExpress.XtraEditors
         public bool Handled { get; set; }
     }
     public delegate void ListBoxDrawItemEventHandler(object sender, ListBoxDrawItemEventArgs e);
+
+    public class CustomItemDisplayTextEventArgs : EventArgs
+    {
+        public CustomItemDisplayTextEventArgs(object item, object value, string displayText) { Item = item; Value = value; DisplayText = displayText; }
+        public object Item { get; }
+        public object Value { get; }
+        public string DisplayText { get; set; }
+    }
+    public delegate void CustomItemDisplayTextEventHandler(object sender, CustomItemDisplayTextEventArgs e);
+
+    /// <summary>Asks for one line of text in a small dialog; null when it is cancelled.</summary>
+    public static class XtraInputBox
+    {
+        public static string Show(string prompt, string title, string defaultResponse)
+        {
+            using (var f = new Form { Text = title, FormBorderStyle = FormBorderStyle.FixedDialog, StartPosition = FormStartPosition.CenterParent, MinimizeBox = false, MaximizeBox = false, ShowInTaskbar = false, ClientSize = new Size(360, 110) })
+            {
+                var label = new Label { Text = prompt, Location = new Point(12, 12), Size = new Size(336, 20) };
+                var text = new TextBox { Text = defaultResponse ?? "", Location = new Point(12, 36), Size = new Size(336, 20) };
+                var ok = new Button { Text = "OK", DialogResult = DialogResult.OK, Location = new Point(192, 72) };
+                var cancel = new Button { Text = "Cancel", DialogResult = DialogResult.Cancel, Location = new Point(273, 72) };
+                f.Controls.AddRange(new Control[] { label, text, ok, cancel });
+                f.AcceptButton = ok; f.CancelButton = cancel;
+                return f.ShowDialog() == DialogResult.OK ? text.Text : null;
+            }
+        }
+    }
 }
