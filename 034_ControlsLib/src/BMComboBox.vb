@@ -22,6 +22,16 @@ Public Class BMComboBox
         End Get
     End Property
 
+    ''' <summary>Adds an item to the list.</summary>
+    Public Sub AddItem(ByVal item As Object)
+        Properties.Items.Add(item)
+    End Sub
+
+    ''' <summary>The list's items, in order.</summary>
+    Public Function GetItems() As List(Of Object)
+        Return Properties.Items.Cast(Of Object)().ToList()
+    End Function
+
     Public Property AutoCompleteCustomSource As AutoCompleteStringCollection
     Public Property AutoCompleteMode As AutoCompleteMode = AutoCompleteMode.None
     Public Property AutoCompleteSource As AutoCompleteSource = AutoCompleteSource.None

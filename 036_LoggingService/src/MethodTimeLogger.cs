@@ -14,7 +14,7 @@ namespace LoggingService
     /// Emits the per-method QoS timing event. Lives in the LoggingService package because the logger
     /// lives here, so each consuming application calls it the same way.
     /// </summary>
-    public static class MethodTimeLogger
+    public partial class MethodTimeLogger
     {
         /// <summary>QoS methods currently executing, as a parent/child timing tree.</summary>
         private sealed class QosOperation

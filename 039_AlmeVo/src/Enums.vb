@@ -992,8 +992,6 @@ Public Class Enums
         ''' The only member is 1, so an uninitialised value (0) has no name.
         ''' </summary>
         AlertOffCount = 1
-        ' Names the Common_Objects files use that no member above stands for.
-        Debug = 2
     End Enum
 
     Public Enum ErrorMessageTypes

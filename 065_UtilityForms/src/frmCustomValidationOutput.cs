@@ -398,8 +398,8 @@ namespace UtilityForms
                 {
                     loadDest();
                 }
-                dgSource.SetProperties(true, gvSource);
-                dgDest.SetProperties(true, gvDest);
+                dgSource.SetProperties(true, gvSource, false, false);
+                dgDest.SetProperties(true, gvDest, false, false);
                 gvSource.BestFitColumns();
                 gvDest.BestFitColumns();
             }

@@ -132,6 +132,8 @@ namespace UtilityClasses
         Coupon,
         Statement,
         StopFile,
-        PositivePay
+        PositivePay,
+        /// <summary>ACH files (the custom outputs LoadLockboxTypes lists are of this type).</summary>
+        ACH
     }
 }

@@ -76,7 +76,7 @@ namespace APApplicationLayer
                 // of charges gives CreditMemo, and so does a tie.
                 if (dAmount >= dAmount2)
                 {
-                    p.PaymentType = AlmeVo.Enums.PaymentTypes.CreditMemo;
+                    p.PaymentType = AlmeVo.Enums.PaymentTypes.CreditMemoApplied;
                 }
 
                 // dAmount is a running pool of credit that is used up in the order invoices and
@@ -102,7 +102,7 @@ namespace APApplicationLayer
 
                         // The credit pool is offset only for credit memos. Other payment types
                         // apply each line's remaining amount unchanged.
-                        if (p.PaymentType == AlmeVo.Enums.PaymentTypes.CreditMemo)
+                        if (p.PaymentType == AlmeVo.Enums.PaymentTypes.CreditMemoApplied)
                         {
                             // A credit line takes the whole pool only when its remainder is at
                             // least the pool. After that the pool is zero, so later lines are not
@@ -185,7 +185,7 @@ namespace APApplicationLayer
                 p.PaymentDate = oPayment.PaymentDate;
                 p.PaymentCC = oPayment.PaymentCC;
                 p.Invoices = oPayment.Invoices;
-                p.PaymentType = AlmeVo.Enums.PaymentTypes.CreditMemo;
+                p.PaymentType = AlmeVo.Enums.PaymentTypes.CreditMemoApplied;
                 
                 // Credit lines and regular lines are separated first, so every credit can walk the
                 // full list of regular lines.

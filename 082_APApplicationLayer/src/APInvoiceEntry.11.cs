@@ -1,5 +1,4 @@
 using APBusiness;
-using GLFunctions.Exceptions;
 using System.Diagnostics;
 using System.Linq;
 using Caliber.Exceptions;
@@ -13,6 +12,7 @@ using Abstracts.General;
 using Abstracts.AP.Payments;
 using APFunctions;
 using static AlmeVo.Enums;
+using WorkFlowActionTypes = APStatic.Enums.APEnums.WorkFlowActionTypes;
 using APStatic.Enums;
 using LoggingService;
 using System.Reflection;
@@ -76,10 +76,10 @@ namespace APApplicationLayer
                 // draw from the check sequence.
                 if (oPayment.CheckNumber == 0 &&
                     oPayment.PaymentType != AlmeVo.Enums.PaymentTypes.WireTransfer &&
-                    oPayment.PaymentType != AlmeVo.Enums.PaymentTypes.SpecialInvoiceCheck &&
+                    oPayment.PaymentType != AlmeVo.Enums.PaymentTypes.Online &&
                     oPayment.PaymentType != AlmeVo.Enums.PaymentTypes.ManualCheck &&
-                    oPayment.PaymentType != AlmeVo.Enums.PaymentTypes.SpecialInvoiceCredit &&
-                    oPayment.PaymentType != AlmeVo.Enums.PaymentTypes.ElectronicFundsTransfer)
+                    oPayment.PaymentType != AlmeVo.Enums.PaymentTypes.CreditMemoApplied &&
+                    oPayment.PaymentType != AlmeVo.Enums.PaymentTypes.ACH)
                 {
                     oPayment.CheckNumber = oLoadFunctions.GetNextCheckNumber(oPayment.ClientID, nBankAccountID);
                 }
@@ -190,7 +190,7 @@ namespace APApplicationLayer
                             "Invoice Paid");
                         // Manual and special-invoice checks record the user-entered payment date
                         // instead of the action's default date.
-                        if (oPayment.PaymentType == AlmeVo.Enums.PaymentTypes.SpecialInvoiceCheck ||
+                        if (oPayment.PaymentType == AlmeVo.Enums.PaymentTypes.Online ||
                             oPayment.PaymentType == AlmeVo.Enums.PaymentTypes.ManualCheck)
                         {
                             if (invoice.InvoiceDetails != null)
@@ -215,7 +215,7 @@ namespace APApplicationLayer
                 // payment built here is expected to carry SpecialInvoiceCredit, so the recursion
                 // stops after one level. It is posted with validation overridden. Any invoice with
                 // null InvoiceDetails throws here, after everything above has already been saved.
-                if (oPayment.Invoices.Any(i => i.InvoiceDetails.Amount < 0) && oPayment.PaymentType != AlmeVo.Enums.PaymentTypes.SpecialInvoiceCredit)
+                if (oPayment.Invoices.Any(i => i.InvoiceDetails.Amount < 0) && oPayment.PaymentType != AlmeVo.Enums.PaymentTypes.CreditMemoApplied)
                 {
                     PaymentABS creditMemoPayment = GetCreditMemoPayment(oPayment);
                     PostPayment(creditMemoPayment, true); 
@@ -244,7 +244,7 @@ namespace APApplicationLayer
                 {
                     // Every payment is validated before any is voided. One bad payment rejects the
                     // whole batch, so a partial void does not happen from validation.
-                    ValidationError ve = this.ValidationErrors(p, dtVoidDate, ValidationErrorSeverity.Normal).FirstOrDefault();
+                    ValidationError ve = this.ValidationErrors(p, dtVoidDate, ValidationErrorSeverity.Info).FirstOrDefault();
                     if (ve != null)
                     {
                         throw new InvalidPaymentException(ve.Message);
@@ -286,7 +286,7 @@ namespace APApplicationLayer
             var stopwatch = Stopwatch.StartNew();
             try
             {
-                ValidationError ve = this.ValidationErrors(oPayment, dtVoidDate, ValidationErrorSeverity.Normal).FirstOrDefault();
+                ValidationError ve = this.ValidationErrors(oPayment, dtVoidDate, ValidationErrorSeverity.Info).FirstOrDefault();
                 if (ve != null)
                 {
                     throw new InvalidPaymentException(ve.Message);
@@ -391,7 +391,7 @@ namespace APApplicationLayer
             var stopwatch = Stopwatch.StartNew();
             try
             {
-                ValidationError ve = this.ValidationErrors(oInvoice, dtVoidDate, ValidationErrorSeverity.Normal).FirstOrDefault();
+                ValidationError ve = this.ValidationErrors(oInvoice, dtVoidDate, ValidationErrorSeverity.Info).FirstOrDefault();
                 if (ve != null)
                 {
                     throw new Exception(ve.Message);
@@ -434,7 +434,7 @@ namespace APApplicationLayer
             var stopwatch = Stopwatch.StartNew();
             try
             {
-                ValidationError ve = this.ValidationErrors(oInvoice, dtVoidDate, ValidationErrorSeverity.Normal).FirstOrDefault();
+                ValidationError ve = this.ValidationErrors(oInvoice, dtVoidDate, ValidationErrorSeverity.Info).FirstOrDefault();
                 if (ve != null)
                 {
                     throw new Exception(ve.Message);

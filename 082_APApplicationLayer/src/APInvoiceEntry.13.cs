@@ -33,46 +33,46 @@ namespace APApplicationLayer
                 var iPaymentTypeValue = 0;
                 switch (ePaymentType)
                 {
-                    case AlmeVo.Enums.PaymentTypes.Checking:
+                    case AlmeVo.Enums.PaymentTypes.Cash:
                         iPaymentTypeValue = 1;
                         break;
-                    case AlmeVo.Enums.PaymentTypes.CreditCard:
+                    case AlmeVo.Enums.PaymentTypes.Check:
                         iPaymentTypeValue = 2;
                         break;
-                    case AlmeVo.Enums.PaymentTypes.DigitalEasyPay:
+                    case AlmeVo.Enums.PaymentTypes.MoneyOrder:
                         iPaymentTypeValue = 4;
                         break;
-                    case AlmeVo.Enums.PaymentTypes.DigitalSTP:
+                    case AlmeVo.Enums.PaymentTypes.CreditCard:
                         iPaymentTypeValue = 8;
                         break;
-                    case AlmeVo.Enums.PaymentTypes.PaymentOn:
+                    case AlmeVo.Enums.PaymentTypes.CashiersCheck:
                         iPaymentTypeValue = 16;
                         break;
-                    case AlmeVo.Enums.PaymentTypes.MedicalPay:
+                    case AlmeVo.Enums.PaymentTypes.PayPal:
                         iPaymentTypeValue = 32;
                         break;
-                    case AlmeVo.Enums.PaymentTypes.PrePaid:
+                    case AlmeVo.Enums.PaymentTypes.WireTransfer:
                         iPaymentTypeValue = 64;
                         break;
-                    case AlmeVo.Enums.PaymentTypes.Savings:
+                    case AlmeVo.Enums.PaymentTypes.ACH:
                         iPaymentTypeValue = 128;
                         break;
-                    case AlmeVo.Enums.PaymentTypes.Staging:
+                    case AlmeVo.Enums.PaymentTypes.SystemCredit:
                         iPaymentTypeValue = 256;
                         break;
-                    case AlmeVo.Enums.PaymentTypes.VGS_Check:
+                    case AlmeVo.Enums.PaymentTypes.Veltalix:
                         iPaymentTypeValue = 512;
                         break;
-                    case AlmeVo.Enums.PaymentTypes.VGS_CreditCard:
+                    case AlmeVo.Enums.PaymentTypes.Avid:
                         iPaymentTypeValue = 1024;
                         break;
-                    case AlmeVo.Enums.PaymentTypes.VGS_EasyPay:
+                    case AlmeVo.Enums.PaymentTypes.MutualPay:
                         iPaymentTypeValue = 2048;
                         break;
                 }
                 // Walks the mask from the highest bit (2048) down to 1, halving each step; a bit
                 // is "set" when the remaining amount is at least that bit's value, and that value
-                // is then subtracted. Example: a mask of 2049 with Checking (1) first strips 2048,
+                // is then subtracted. Example: a mask of 2049 with Cash (1) first strips 2048,
                 // leaves 1, and returns true at the last step.
                 var iFirstDigitValue = 2048;
                 // Bits above 2048 are never examined or subtracted, so a mask of 4096 or more

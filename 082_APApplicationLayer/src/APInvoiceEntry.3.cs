@@ -9,6 +9,7 @@ using APUtilities;
 using APBusiness;
 using AlmeVo;
 using static AlmeVo.Enums;
+using WorkFlowActionTypes = APStatic.Enums.APEnums.WorkFlowActionTypes;
 using System;
 using System.Collections.Generic;
 using System.Data;
@@ -63,7 +64,7 @@ namespace APApplicationLayer
 						int lineItemId = 0;
 						thisMessage = "";
 						item.InvoiceID = Invoice.InvoiceID;
-						if (item.VendorLICode != "" && Invoice.InvoiceDetails.Payee.PayeeType == ObjectTypes.Vendors)
+						if (item.VendorLICode != "" && Invoice.InvoiceDetails.Payee.PayeeType == ObjectTypes.Vendor)
 						{
 							int vendorCodeId = 0;
 							if (!handling.ValidateVendorLineItemCode(item, Invoice.InvoiceDetails.Payee.PayeeID, Invoice.ClientID, APConn.UserID, ref vendorCodeId, ref message))
@@ -208,7 +209,7 @@ namespace APApplicationLayer
 					}
 				}
 
-				APClientDisplayAbs client = Clients.FirstOrDefault(p => p.ClientId == Invoice.ClientID);
+				APClientDisplayAbs client = Clients.FirstOrDefault(p => p.ClientID == Invoice.ClientID);
 
 				// Only a change from not rejected to rejected during this edit adds an automatic
 				// not-ready-to-pay action. It is added only when a ready-to-pay action is still in
@@ -328,7 +329,7 @@ namespace APApplicationLayer
 
 							// For manual and offset payments, a Paid action posts on the manual
 							// payment date rather than on the date the action was taken.
-							if (Invoice.InvoiceDetails.PaymentType == PayTypes.Manual || Invoice.InvoiceDetails.PaymentType == PayTypes.Offset)
+							if (Invoice.InvoiceDetails.PaymentType == AlmeVo.Enums.PaymentTypes.ManualCheck || Invoice.InvoiceDetails.PaymentType == AlmeVo.Enums.PaymentTypes.CreditMemoApplied)
 							{
 								if (action.ActionType == WorkFlowActionTypes.Paid)
 								{
@@ -501,7 +502,7 @@ namespace APApplicationLayer
 								if (!payment.Voided && app.InvoiceID == Invoice.InvoiceID && !app.IsDeleted)
 								{
 									APInvoiceLineItemAbs li = Invoice.LineItems.Find(l => l.LineItemID == app.LineItemID);
-									if (li == null || li.ObjectState != ObjectStates.IsDeleted)
+									if (li == null || li.ObjectState != ObjectStates.Deleted)
 									{
 										if (li != null)
 										{

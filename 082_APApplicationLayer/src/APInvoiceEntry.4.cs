@@ -28,7 +28,7 @@ namespace APApplicationLayer
                 {
                     return false;
                 }
-                if (ili.ObjectState == ObjectStates.Saved)
+                if (ili.ObjectState == ObjectStates.NoChange)
                 {
                     //we don't save, only load these.
                     return false;
@@ -198,12 +198,12 @@ namespace APApplicationLayer
                 foreach (PaymentTypes eType in Enum.GetValues(typeof(PaymentTypes)))
                 {
                     bool bShouldIAdd = false;
-                    // CHK, AAL and NotAssigned are always listed, whatever the bitmasks hold.
+                    // Check and ManualCheck are always listed, whatever the bitmasks hold.
                     // CentralDisbursing depends only on bEnableCentralDisbursing. Every other type
                     // has to pass both the company mask and the payee mask.
-                    if (eType == AlmeVo.Enums.PaymentTypes.CHK || eType == AlmeVo.Enums.PaymentTypes.NotAssigned || eType == AlmeVo.Enums.PaymentTypes.AAL)
+                    if (eType == AlmeVo.Enums.PaymentTypes.Check || eType == AlmeVo.Enums.PaymentTypes.ManualCheck)
                     {
-                        //Include CHK, AAL, and Not Assigned (-1).
+                        //Include Check and ManualCheck (-1).
                         bShouldIAdd = true;
                     }
                     else if (eType == AlmeVo.Enums.PaymentTypes.CentralDisbursing)

@@ -85,35 +85,35 @@ namespace APApplicationLayer
                 switch (action.ActionType)
                 {
                     case WorkFlowActionTypes.Create:
-                        oAlert.AlertEventType = AlertEventTypes.APInvoiceCreated;
+                        oAlert.AlertEventType = AlertEventTypes.InvoiceCreated;
                         oAlert.AlertText = String.Format("A new invoice has been created for {0} in the amount of {1}.", payee, amountText);
                         break;
                     case WorkFlowActionTypes.Approve:
-                        oAlert.AlertEventType = AlertEventTypes.APInvoiceLevelOneApproved;
+                        oAlert.AlertEventType = AlertEventTypes.InvoiceAPApproved;
                         oAlert.AlertText = String.Format("An invoice for {0} in the amount of {1} has been AP Approved.", payee, amountText);
                         break;
                     case WorkFlowActionTypes.CFOApprove:
-                        oAlert.AlertEventType = AlertEventTypes.APInvoiceLevelTwoApproved;
+                        oAlert.AlertEventType = AlertEventTypes.InvoiceMGRApproved;
                         oAlert.AlertText = String.Format("An invoice for {0} in the amount of {1} has been manager approved.", payee, amountText);
                         break;
                     case WorkFlowActionTypes.CCApprove:
-                        oAlert.AlertEventType = AlertEventTypes.APInvoiceLevelThreeApproved;
+                        oAlert.AlertEventType = AlertEventTypes.InvoiceBoardApproved;
                         oAlert.AlertText = String.Format("An invoice for {0} in the amount of {1} has been board approved.", payee, amountText);
                         break;
                     case WorkFlowActionTypes.ReadyToPay:
-                        oAlert.AlertEventType = AlertEventTypes.APInvoiceReadyToPay;
+                        oAlert.AlertEventType = AlertEventTypes.InvoiceReadyToPay;
                         oAlert.AlertText = String.Format("An invoice for {0} in the amount of {1} has been marked as ready to pay.", payee, amountText);
                         break;
                     case WorkFlowActionTypes.Reject:
-                        oAlert.AlertEventType = AlertEventTypes.APInvoiceRejected;
+                        oAlert.AlertEventType = AlertEventTypes.InvoiceRejected;
                         oAlert.AlertText = String.Format("An invoice for {0} in the amount of {1} has been rejected.", payee, amountText);
                         break;
                     case WorkFlowActionTypes.Void:
-                        oAlert.AlertEventType = AlertEventTypes.APInvoiceVoided;
+                        oAlert.AlertEventType = AlertEventTypes.InvoiceVoided;
                         oAlert.AlertText = String.Format("An invoice for {0} in the amount of {1} has been voided.", payee, amountText);
                         break;
                     case WorkFlowActionTypes.PostToGL:
-                        oAlert.AlertEventType = AlertEventTypes.APInvoicePostedToGL;
+                        oAlert.AlertEventType = AlertEventTypes.InvoiceAPPosted;
                         oAlert.AlertText = String.Format("An invoice for {0} in the amount of {1} has been posted to the GL.", payee, amountText);
                         break;
                 }

@@ -15,6 +15,7 @@ using Caliber.Exceptions;
 using APBusiness.Functions;
 using Caliber.Models.Settings;
 using static AlmeVo.Enums;
+using WorkFlowActionTypes = APStatic.Enums.APEnums.WorkFlowActionTypes;
 using LoggingService;
 using static APStatic.Enums.APEnums;
 
@@ -79,7 +80,7 @@ namespace APApplicationLayer
             try
             {
                 // Company payments skip the sign check entirely.
-                if (oPayment.PaymentType == ePaymentType.CompanyPayment) return true;
+                if (oPayment.PaymentType == AlmeVo.Enums.PaymentTypes.CentralDisbursing) return true;
                 decimal invoiceTotal, creditTotal = 0;
 
                 // Vendor-credit lines count against the total. For example, invoice lines of 100
@@ -284,22 +285,22 @@ namespace APApplicationLayer
                 }
                 catch (Exception ex)
                 {
-                    lErrors.Add(new ValidationError(ex.Message, ValidationErrorSeverity.Error));
+                    lErrors.Add(new ValidationError(ex.Message, ValidationErrorSeverity.Critical));
                     return lErrors.ToArray();
                 }
 
                 // Severity is compared by its numeric enum value. The line item checks run only
-                // when the requested minimum is at least Error, and the repost warning only when
+                // when the requested minimum is at least Critical, and the repost warning only when
                 // it is at least Warning.
                 var iValue = (int)eMinSeverity;
                 //LineItem validation
-                if (iValue >= (int)ValidationErrorSeverity.Error && oInvoice.LineItems != null && oInvoice.LineItems.Count > 0)
+                if (iValue >= (int)ValidationErrorSeverity.Critical && oInvoice.LineItems != null && oInvoice.LineItems.Count > 0)
                 {
                     if (!ExpensesAreValid(oInvoice.LineItems.ToArray()))
-                        lErrors.Add(new ValidationError("Line item expense account is missing or inactive.", ValidationErrorSeverity.Error));
+                        lErrors.Add(new ValidationError("Line item expense account is missing or inactive.", ValidationErrorSeverity.Critical));
 
                     if (!LineItemAmountsAreValid(oInvoice.LineItems.ToArray()))
-                        lErrors.Add(new ValidationError("Line item amount must be greater than 0.", ValidationErrorSeverity.Error));
+                        lErrors.Add(new ValidationError("Line item amount must be greater than 0.", ValidationErrorSeverity.Critical));
                 }
                 if (iValue >= (int)ValidationErrorSeverity.Warning)
                 {
@@ -354,15 +355,15 @@ namespace APApplicationLayer
                 }
                 catch (Exception ex)
                 {
-                    lErrors.Add(new ValidationError(ex.Message, ValidationErrorSeverity.Error));
+                    lErrors.Add(new ValidationError(ex.Message, ValidationErrorSeverity.Critical));
                     return lErrors.ToArray();
                 }
 
-                if (iValue >= (int)ValidationErrorSeverity.Error)
+                if (iValue >= (int)ValidationErrorSeverity.Critical)
                 {
                     //Make sure cost centers are valid
                     if (!CostCentersAreValid(oInvoice, oSetting))
-                        lErrors.Add(new ValidationError("Cost Centers are required for this Client.", ValidationErrorSeverity.Error));
+                        lErrors.Add(new ValidationError("Cost Centers are required for this Client.", ValidationErrorSeverity.Critical));
 
                     //If expense is on Accrual Basis, determine if expenses have been posted to GL
                     if (oInvoice.APBasis == AccountingBasis.Accrual)
@@ -384,7 +385,7 @@ namespace APApplicationLayer
                                     {
                                         if (oMergeToPostStage.PendingActions.Any(a => a.ActionType == WorkFlowActionTypes.PostToGL && a.ActionID == 0))
                                         {
-                                            lErrors.Add(new ValidationError("Expenses have already posted to the GL.", ValidationErrorSeverity.Error));
+                                            lErrors.Add(new ValidationError("Expenses have already posted to the GL.", ValidationErrorSeverity.Critical));
                                         }
 
                                     }
@@ -401,18 +402,18 @@ namespace APApplicationLayer
                             var pendingAction = ICPProcessing.PendingActions.FirstOrDefault(a => a.ActionType == WorkFlowActionTypes.PostToGL);
 
                             if (pendingAction.ActionTakenDate < oInvoice.InvoiceDates.InvoiceDate)
-                                lErrors.Add(new ValidationError("Invoice date occurs after the post to GL date.", ValidationErrorSeverity.Error));
+                                lErrors.Add(new ValidationError("Invoice date occurs after the post to GL date.", ValidationErrorSeverity.Critical));
                         }
 
                         // An ID of 0 is treated the same as no account at all.
                         if (oInvoice.InvoiceDetails.PaymentGLAccount == null || oInvoice.InvoiceDetails.PaymentGLAccount.AccountID == 0)
-                            lErrors.Add(new ValidationError("Payment account is required when posting expenses to the GL.", ValidationErrorSeverity.Error));
+                            lErrors.Add(new ValidationError("Payment account is required when posting expenses to the GL.", ValidationErrorSeverity.Critical));
 
                         // Accrual posting needs the client's AP account as well as the invoice's
                         // payment account. An ID of 0 again counts as missing.
                         var apAccount = GetClient(Invoice.ClientID).APAccount;
                         if (apAccount == null || apAccount.AccountID == 0)
-                            lErrors.Add(new ValidationError("AP account is required when posting expenses to the GL.", ValidationErrorSeverity.Error));
+                            lErrors.Add(new ValidationError("AP account is required when posting expenses to the GL.", ValidationErrorSeverity.Critical));
                     }
                 }
 

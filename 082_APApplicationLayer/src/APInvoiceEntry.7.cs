@@ -18,11 +18,13 @@ using APUtilities.Models;
 
 using Caliber.Exceptions;
 using Caliber.Models;
+using Calibre.Constants.Numbers;
 
 
 using GLEmtpyClasses;
 using GLFunctions;
-using GLFunctions.Exceptions;
+using LoadFunctionsBusiness = APFunctions.LoadFunctionsBusiness;
+using SaveFunctionsBusiness = GLFunctions.SaveFunctionsBusiness;
 
 using static AlmeVo.Enums;
 
@@ -54,12 +56,12 @@ namespace APApplicationLayer
 
                 // Any severity at or above Fatal runs the fatal checks, so asking for Correctable
                 // also includes the Fatal ones.
-                if ( eMinSeverity >= ValidationErrorSeverity.Fatal )
+                if ( eMinSeverity >= ValidationErrorSeverity.Critical )
                 {
                     //Payment Status is not Ready To Pay
                     if ( !InvoiceStatusIsValid( oInvoice ))
                     {
-                        oErrorList.Add( new ValidationError( "Invoice is not in a payable state.", ValidationErrorSeverity.Fatal ));
+                        oErrorList.Add( new ValidationError( "Invoice is not in a payable state.", ValidationErrorSeverity.Critical ));
                     }
                 }
 
@@ -94,7 +96,7 @@ namespace APApplicationLayer
             {
                 List<ValidationError> oErrorList = new List<ValidationError>();
 
-                if ( eMinSeverity >= ValidationErrorSeverity.Fatal )
+                if ( eMinSeverity >= ValidationErrorSeverity.Critical )
                 {
                     // The payable-state error comes from the shared helper, so only the workflow
                     // check is added here.
@@ -103,7 +105,7 @@ namespace APApplicationLayer
                     //Ready To Pay Workflow task isn't complete
                     if ( !IsWorkflowTypeComplete( oInvoice, APEnums.WorkFlowTypes.ReadyToPay ))
                     {
-                        oErrorList.Add( new ValidationError( "Ready to Pay not Complete!", ValidationErrorSeverity.Fatal ));
+                        oErrorList.Add( new ValidationError( "Ready to Pay not Complete!", ValidationErrorSeverity.Critical ));
                     }
                 }
 
@@ -138,28 +140,28 @@ namespace APApplicationLayer
             {
                 List<ValidationError> oErrorList = new List<ValidationError>();
 
-                if ( eMinSeverity >= ValidationErrorSeverity.Fatal )
+                if ( eMinSeverity >= ValidationErrorSeverity.Critical )
                 {
                     //Payment Status is not Ready To Pay
                     if ( !InvoiceStatusIsValid( oInvoice ))
                     {
-                        oErrorList.Add( new ValidationError( "Invoice is not in a payable state.", ValidationErrorSeverity.Fatal ));
+                        oErrorList.Add( new ValidationError( "Invoice is not in a payable state.", ValidationErrorSeverity.Critical ));
                     }
 
                     //Ready To Pay Workflow task isn't complete
                     if ( !IsWorkflowTypeComplete( oInvoice, APEnums.WorkFlowTypes.ReadyToPay ))
                     {
-                        oErrorList.Add( new ValidationError( "Ready to Pay not Complete!", ValidationErrorSeverity.Fatal ));
+                        oErrorList.Add( new ValidationError( "Ready to Pay not Complete!", ValidationErrorSeverity.Critical ));
                     }
                 }
 
                 // Insurance is Correctable, not Fatal. The role names allow the listed roles to
                 // override the hold on an expired policy.
-                if ( eMinSeverity >= ValidationErrorSeverity.Correctable )
+                if ( eMinSeverity >= ValidationErrorSeverity.Warning )
                 {
                     if (!InsuranceStatusIsValid(oInvoice))
                     {
-                        oErrorList.Add(new ValidationError("The selected vendor has an expired insurance policy that designates that payments are to be held if expired.", ValidationErrorSeverity.Correctable, new string[] { "Administrator", "Division Administrator", "Accounting Administrator" }));
+                        oErrorList.Add(new ValidationError("The selected vendor has an expired insurance policy that designates that payments are to be held if expired.", ValidationErrorSeverity.Warning, new string[] { "Administrator", "Division Administrator", "Accounting Administrator" }));
                     }
                 }
 
@@ -201,7 +203,7 @@ namespace APApplicationLayer
                 var paymentList = new LoadFunctionsBusiness(APConn).LoadPayments(pInvoice.InvoiceID);
 
                 // The severity is compared as an int against One and Two, where the other
-                // overloads compare against the enum. This relies on Fatal and Correctable having
+                // overloads compare against the enum. This relies on Critical and Warning having
                 // those numeric values.
                 if ( iMinSeverity >= TinyConstants.One )
                 {
@@ -211,11 +213,11 @@ namespace APApplicationLayer
                         // whatever this lookup finds; the value found here does not change which
                         // errors are returned.
                         var invoiceStatus = InvoiceStatuses( pInvoice ).FirstOrDefault( s => s.StatusType == APEnums.APStatus.Voided && !s.StatusIsTrue );
-                        errorList.Add( new ValidationError( "Invoice already voided.", ValidationErrorSeverity.Fatal ));
+                        errorList.Add( new ValidationError( "Invoice already voided.", ValidationErrorSeverity.Critical ));
                     }
                     if ( dtVoidDate < pInvoice.InvoiceDates.InvoiceDate )
                     {
-                        errorList.Add( new ValidationError( "Void date cannot occur before invoice date.", ValidationErrorSeverity.Fatal ));
+                        errorList.Add( new ValidationError( "Void date cannot occur before invoice date.", ValidationErrorSeverity.Critical ));
                     }
                     // Only voided payments that carry a void transaction ID above zero can be
                     // checked against the void date, because the comparison needs the void
@@ -229,7 +231,7 @@ namespace APApplicationLayer
 
                         if ( paymentVoidDate > dtVoidDate )
                         {
-                            errorList.Add( new ValidationError( "Void date cannot occur before payment void date.", ValidationErrorSeverity.Fatal ));
+                            errorList.Add( new ValidationError( "Void date cannot occur before payment void date.", ValidationErrorSeverity.Critical ));
                         }
                     }
                 }
@@ -238,7 +240,7 @@ namespace APApplicationLayer
                 {
                     if ( pInvoice.Refund )
                     {
-                        errorList.Add(new ValidationError("This invoice is for a homeowner refund, reversing this invoice will cause the refund AR Transaction to be reversed.", ValidationErrorSeverity.Correctable, new string[] { "Administrator", "Division Administrator", "Accounting Administrator"}));
+                        errorList.Add(new ValidationError("This invoice is for a homeowner refund, reversing this invoice will cause the refund AR Transaction to be reversed.", ValidationErrorSeverity.Warning, new string[] { "Administrator", "Division Administrator", "Accounting Administrator"}));
                     }
 
                     int invoicesOnPayment = 0;
@@ -247,7 +249,7 @@ namespace APApplicationLayer
                     {
                         if ( payment.Invoices.Any( i => i.InvoiceID != pInvoice.InvoiceID ))
                         {
-                            errorList.Add( new ValidationError( "One of the payments for this invoice is linked to another invoice.", ValidationErrorSeverity.Correctable, new string[] { "Administrator", "Division Administrator", "Accounting Administrator" } ));
+                            errorList.Add( new ValidationError( "One of the payments for this invoice is linked to another invoice.", ValidationErrorSeverity.Warning, new string[] { "Administrator", "Division Administrator", "Accounting Administrator" } ));
                             // Once a payment shared with another invoice is found, the loop stops.
                             // Later payments are then neither counted nor validated, and
                             // invoicesOnPayment only holds the total of the payments walked before
@@ -270,7 +272,7 @@ namespace APApplicationLayer
 
                     if ( invoicesOnPayment > TinyConstants.Zero )
                     {
-                        errorList.Add( new ValidationError( $"Voiding this invoice will also void { invoicesOnPayment } payment(s).", ValidationErrorSeverity.Correctable, new string[] { "Administrator", "Division Administrator", "Accounting Administrator", "Void Payment" } ));
+                        errorList.Add( new ValidationError( $"Voiding this invoice will also void { invoicesOnPayment } payment(s).", ValidationErrorSeverity.Warning, new string[] { "Administrator", "Division Administrator", "Accounting Administrator", "Void Payment" } ));
                     }
                 }
 
@@ -305,24 +307,24 @@ namespace APApplicationLayer
 
                 List<ValidationError> oErrorList = new List<ValidationError>();
 
-                if (eMinSeverity >= ValidationErrorSeverity.Fatal)
+                if (eMinSeverity >= ValidationErrorSeverity.Critical)
                 {
                     //Total Payment Amount has to be greater than 0
                     if ( !PaymentAmountFunctions.IsNetPaymentAmountValid( oPayment.Amount ))
                     {
-                        oErrorList.Add(new ValidationError("Payment applications cannot produce a negative check amount. Reduce the applied credit and try again.", ValidationErrorSeverity.Fatal));
+                        oErrorList.Add(new ValidationError("Payment applications cannot produce a negative check amount. Reduce the applied credit and try again.", ValidationErrorSeverity.Critical));
                     }
 
                     //Could be a credit and still have no payment.
                     if ( !oPayment.AppliedPayments.Any( ap => ap.ID == 0 ) && !oPayment.CentralDisburmentApplied && oPayment.Amount > 0 )
                     {
-                        oErrorList.Add(new ValidationError("Payment must have at least one payment application.", ValidationErrorSeverity.Fatal));
+                        oErrorList.Add(new ValidationError("Payment must have at least one payment application.", ValidationErrorSeverity.Critical));
                     }
 
                     //Payment has to have the AP Account attached to it.
                     if (!PaymentAPAccountIsValid(oPayment))
                     {
-                        oErrorList.Add(new ValidationError("AP account is missing! Please contact Zentrix Support immediately.", ValidationErrorSeverity.Fatal));
+                        oErrorList.Add(new ValidationError("AP account is missing! Please contact Zentrix Support immediately.", ValidationErrorSeverity.Critical));
                     }
                 }
 
@@ -372,20 +374,20 @@ namespace APApplicationLayer
                 {
                     if ( oPayment.Voided )
                     {
-                        errorList.Add( new ValidationError( $"Payment has already been voided under transactionID { oPayment.VoidGLTransactionID }.", ValidationErrorSeverity.Fatal ));
+                        errorList.Add( new ValidationError( $"Payment has already been voided under transactionID { oPayment.VoidGLTransactionID }.", ValidationErrorSeverity.Critical ));
                         // A payment that is already voided returns at once with only this error,
                         // so the date, reconciliation and posting-period checks are skipped for
                         // it.
                         return errorList.ToArray();
                     }
-                    if ( oPayment.PaymentType == AlmeVo.Enums.PaymentTypes.Manual )
+                    if ( oPayment.PaymentType == AlmeVo.Enums.PaymentTypes.ManualCheck )
                     {
-                        errorList.Add(new ValidationError("A manual or on-line payment cannot be voided directly, the entire invoice must be voided.", ValidationErrorSeverity.Fatal ));
+                        errorList.Add(new ValidationError("A manual or on-line payment cannot be voided directly, the entire invoice must be voided.", ValidationErrorSeverity.Critical ));
                     }
 
                     if ( oPayment.FromAPI )
                     {
-                        errorList.Add(new ValidationError("A payment imported via the Zentrix API cannot be voided directly, the entire invoice must be voided.", ValidationErrorSeverity.Fatal ));
+                        errorList.Add(new ValidationError("A payment imported via the Zentrix API cannot be voided directly, the entire invoice must be voided.", ValidationErrorSeverity.Critical ));
                     }
 
                     var orginalTransaction = LoadTransaction( oPayment.GLTransactionID );
@@ -395,14 +397,14 @@ namespace APApplicationLayer
                     // reconciled, the void is blocked.
                     if ( orginalTransaction != null && orginalTransaction.GLRecords != null && orginalTransaction.GLRecords.Any( gl => gl.Reconciled ))
                     {
-                        errorList.Add( new ValidationError( "Payments that have been reconciled cannot be voided, you must first rollback the reconciliation for the payment in question.", ValidationErrorSeverity.Fatal ));
+                        errorList.Add( new ValidationError( "Payments that have been reconciled cannot be voided, you must first rollback the reconciliation for the payment in question.", ValidationErrorSeverity.Critical ));
                     }
 
                     // Only the date parts are compared, so a void dated the same day as the
                     // payment passes whatever the time of day.
                     if ( dtVoidDate.Date < oPayment.PaymentDate.Date )
                     {
-                        errorList.Add( new ValidationError( "You are attempting to Void this payment using a void Date that is prior to the Posting Date of the payment, please choose another date.", ValidationErrorSeverity.Fatal ));
+                        errorList.Add( new ValidationError( "You are attempting to Void this payment using a void Date that is prior to the Posting Date of the payment, please choose another date.", ValidationErrorSeverity.Critical ));
                     }
                 }
 
@@ -412,7 +414,7 @@ namespace APApplicationLayer
                     // still override it.
                     if ( !AllowPostingToThisPeriod( oPayment.ClientID, dtVoidDate ))
                     {
-                        errorList.Add( new ValidationError( "Posting period is closed.", ValidationErrorSeverity.Correctable, new string[] { "Administrator", "Division Administrator", "Accounting Administrator" } ));
+                        errorList.Add( new ValidationError( "Posting period is closed.", ValidationErrorSeverity.Warning, new string[] { "Administrator", "Division Administrator", "Accounting Administrator" } ));
                     }
                 }
 
@@ -525,7 +527,7 @@ namespace APApplicationLayer
                     {
                         foreach ( var invoice in oPayment.CDInvoices )
                         {
-                            glRecord = GLDebitEntry(invoice, oPayment);
+                            glRecord = new InvoiceFunctions(APConn).GLDebitEntry(invoice, oPayment);
 
                             glRecord.TransactionID = transaction.TCID;
 
@@ -534,7 +536,7 @@ namespace APApplicationLayer
                     }
                     else
                     {
-                        transaction.GLRecords.AddRange( GLDebitEntries( oPayment, transaction.TCID ));
+                        transaction.GLRecords.AddRange( new InvoiceFunctions(APConn).GLDebitEntries( oPayment, transaction.TCID ));
                     }
 
                     // Credit records are always added after the debits, whichever path built them.
@@ -548,7 +550,7 @@ namespace APApplicationLayer
                 }
 
                 //Set debit and credit amounts to zero if paying an invoice.
-                if ( oPayment.PaymentType == AlmeVo.Enums.PaymentTypes.Invoice )
+                if ( oPayment.PaymentType == AlmeVo.Enums.PaymentTypes.CreditMemoApplied )
                 {
                     foreach ( var glRecord in transaction.GLRecords )
                     {

@@ -31,7 +31,7 @@ namespace APApplicationLayer
             try
             {
                 //do validation before proceeding
-                var firstValidationError = ExpensePostingValidationErrors(oInvoice, ValidationErrorSeverity.Error).FirstOrDefault();
+                var firstValidationError = ExpensePostingValidationErrors(oInvoice, ValidationErrorSeverity.Critical).FirstOrDefault();
                 // Only the first error-severity validation message is raised; any others are not
                 // reported.
                 if (firstValidationError != null) //Check If the invoice passes various validation conditions
@@ -78,11 +78,11 @@ namespace APApplicationLayer
                 // The AP credit is written only when the non-credit line items sum to a positive
                 // amount; a zero or negative total writes no credit entry at all.
                 if (nonVendorCreditLineItems.Sum(l => l.Amount) > 0)
-                    oTran.GLRecords.AddRange(GLCreditExpenseEntries(oInvoice, nonVendorCreditLineItems.ToArray(), oAPAccount, dtPostingDate, oTran.TCID));
+                    oTran.GLRecords.AddRange(new InvoiceFunctions(APConn).GLCreditExpenseEntries(oInvoice, nonVendorCreditLineItems.ToArray(), oAPAccount, dtPostingDate, oTran.TCID));
 
                 //debit ap account
                 if (nonDeletedLineItems.Any(li => li.VendorCredit && !li.IsDeleted))
-                    oTran.GLRecords.AddRange(GLDebitExpenseEntries(oInvoice, oInvoice.LineItems.Where(li => li.VendorCredit && !li.IsDeleted).ToArray(), oAPAccount, dtPostingDate, oTran.TCID));
+                    oTran.GLRecords.AddRange(new InvoiceFunctions(APConn).GLDebitExpenseEntries(oInvoice, oInvoice.LineItems.Where(li => li.VendorCredit && !li.IsDeleted).ToArray(), oAPAccount, dtPostingDate, oTran.TCID));
 
                 return oTran;
             }

@@ -184,9 +184,7 @@ namespace APApplicationLayer
                         sCheckNumber += "Cashier's Check";
                         break;
 
-                    case AlmeVo.Enums.PaymentTypes.TroOp:
                     case AlmeVo.Enums.PaymentTypes.Check:
-                    case AlmeVo.Enums.PaymentTypes.Trust:
                         sCheckNumber += "Check";
                         break;
 
@@ -194,10 +192,10 @@ namespace APApplicationLayer
                         sCheckNumber += "Credit Card";
                         break;
 
-                    case AlmeVo.Enums.PaymentTypes.CreditMemo:
+                    case AlmeVo.Enums.PaymentTypes.CreditMemoApplied:
                         sCheckNumber += "Credit Memo Applied";
                         break;
-                    case AlmeVo.Enums.PaymentTypes.Manual:
+                    case AlmeVo.Enums.PaymentTypes.ManualCheck:
                         sCheckNumber += "Manual Payment";
                         break;
 

@@ -23,6 +23,7 @@ using Caliber.Models.General;
 
 using GLEmtpyClasses;
 using GLFunctions;
+using LoadFunctionsBusiness = APFunctions.LoadFunctionsBusiness;
 
 using static AlmeVo.Enums;
 

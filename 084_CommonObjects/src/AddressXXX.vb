@@ -256,7 +256,7 @@ Public Class AddressXXX
 
             Dim params() As OleDb.OleDbParameter = LoadDBParams()
 
-            If gDT.ExecuteSP("[SaveAddress]", params, erMsg) Then
+            If DT.ExecuteSP("[SaveAddress]", params, erMsg) Then
                 'get the output parameter(s)
                 Dim opIndex As Integer = params.Length - 1
                 ' The output parameter is found by position, so it only works while @NewID is

@@ -152,7 +152,7 @@ Public Class Attribute
             ' This is a soft delete: the row is flagged and stamped with the current user rather
             ' than removed. Both IDs are Integers, so only digits enter the statement text.
             SQL = "UPDATE Attributes SET IsDeleted = 1, LastModified = GETDATE(), ModifiedBy = " & xNullFunctions.iNull(gUsr.RefID, 1) & " WHERE AttributeID = " & xNullFunctions.iNull(mAttributeID, 1)
-            DT.Delete(SQL, eMsg)
+            DT.Delete(SQL, eMsg, 0)
         Catch e As Exception
             eMsg = e.Message
             Return False

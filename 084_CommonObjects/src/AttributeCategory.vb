@@ -119,7 +119,7 @@ Public Class AttributeCategory
             ' This is a soft delete. It sets IsDeleted and records who made the change, and the
             ' row stays in AttributeCategories.
             SQL = "UPDATE AttributeCategories SET IsDeleted = 1, LastModified = GETDATE(), ModifiedBy = " & xNullFunctions.iNull(gUsr.RefID, 1) & " WHERE CategoryID = " & xNullFunctions.iNull(mCategoryID, 1)
-            DT.Delete(SQL, eMsg)
+            DT.Delete(SQL, eMsg, 0)
         Catch e As Exception
             eMsg = e.Message
             Return False

@@ -822,10 +822,10 @@ Public Class Bank
                     ' missing, this step is skipped and Save still returns True.
                     If myClientID IsNot Nothing And myClientSecret IsNot Nothing Then
                         Dim IB As New Integrations.IntegrationPartner
-                        IB = GetIntegrationPartner(Enums.IntegrationPartners.IberiaBank)
+                        IB = CommonFunctions.GetIntegrationPartner(Enums.IntegrationPartners.IberiaBank)
                         IB.ClientId = DECRYPT64(myClientID.SettingValue)
                         IB.ClientSecret = DECRYPT64(myClientSecret.SettingValue)
-                        SaveIntegrationPartner(IB, DT)
+                        CommonFunctions.SaveIntegrationPartner(IB, DT)
                     End If
                 Catch ex As Exception
                     eMsg = ex.Message

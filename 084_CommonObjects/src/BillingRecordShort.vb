@@ -201,7 +201,7 @@ Public Class BillingRecordShort
         SQL = "EXEC [LoadBillingRecordTransactionItemsShort] " & iNull(mBillingRecordID) & ", " & iNull(mBilledItemType) & ", " & iNull(mTAcctID) & ", " & decNull(mAmount)
         ' The list is only cleared after the loads succeed, so on any failed load the previous
         ' transaction items are kept. This failure shows no message, unlike the two below.
-        If Not DT.SelectFill(SQL, "BRI", DS, Err, Nothing) Then
+        If Not DT.SelectFill(SQL, "BRI", DS, Err) Then
             Exit Sub
         End If
         ' dmultiplier is only set in this branch, so it stays 0 otherwise. Because TotalSQFT is an
@@ -221,7 +221,7 @@ Public Class BillingRecordShort
             SQL = "EXEC [LoadUnitBillingRecordItemFields] " & iNull(mClientID)
             ' The parameter case below reads the BRIF table, so it has to be filled before the
             ' loop.
-            If Not DT.SelectFill(SQL, "BRIF", DS, Err, Nothing) Then
+            If Not DT.SelectFill(SQL, "BRIF", DS, Err) Then
                 MsgBox(Err, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                 Exit Sub
             End If
@@ -233,17 +233,17 @@ Public Class BillingRecordShort
                 Dim BRTR As New BillingTransactionRecordShort(DR, mBillingRecordID)
                 ' modify the reccurring amount at this point if calc type is other than non-reccurring
                 Select Case mCalcType
-                    Case xEnums.BillingRecordCalcType.FlatCost ' spread the amount evenly across the transactions 
+                    Case Enums.BillingRecordCalcTypes.EvenDist ' spread the amount evenly across the transactions 
                         ' Each share is rounded to cents separately, so the shares can miss the
                         ' total by a few cents. For example, 100.00 over 3 rows gives 33.33 each,
                         ' which totals 99.99.
                         BRTR.Amount = Math.Round(mAmount / DS.Tables("BRI").Rows.Count, 2)
-                    Case xEnums.BillingRecordCalcType.SQFT
+                    Case Enums.BillingRecordCalcTypes.SQFT
                         ' Unlike the flat and percentage cases, this result is not rounded. With
                         ' 1200.00 over 4000 total square feet, the multiplier is 0.3, so a 1500
                         ' square foot unit gets 450.00.
                         BRTR.Amount = dmultiplier * xNullFunctions.iNull(DR("BillableSQFT"))
-                    Case xEnums.BillingRecordCalcType.Items
+                    Case Enums.BillingRecordCalcTypes.BillingValue
                         ' Here the amount is multiplied by the unit's BillingValue, and the result
                         ' is not rounded.
                         BRTR.Amount = mAmount * xNullFunctions.decNull(DR("BillingValue"))

@@ -233,7 +233,7 @@ Public Class BillingTransactionRecord
     ''' </summary>
     Public ReadOnly Property PostingCodeString() As String
         Get
-            Return mPostingCode.PostingCode
+            Return mPostingCode.bg
         End Get
     End Property
     Public Property CostCenter() As String

@@ -202,7 +202,7 @@ Public Module CentralErrorHandler
         If bIsError Then
             Try
                 Dim ef As New ErrorReporting.Functions
-                ef.LogError(ex, sSource)
+                ef.LogError(ex, sSource, If(SharedObjects.Globals.gUsr Is Nothing, 0, SharedObjects.Globals.gUsr.RefID))
             Catch
             End Try
         End If

@@ -372,8 +372,8 @@ Public Class ClientContactXXX
         Get
             Term = ""
             For Each cm As ClientContactMembership In mMemberOf
-                If cm.StartDate > dNull() Then
-                    Term = Format(cm.StartDate, "M/d/yy") & " - " & IIf(cm.EndDate > dNull() And cm.EndDate > cm.StartDate, Format(cm.EndDate, "M/d/yy"), "")
+                If cm.StartDate > dNull(Nothing) Then
+                    Term = Format(cm.StartDate, "M/d/yy") & " - " & IIf(cm.EndDate > dNull(Nothing) And cm.EndDate > cm.StartDate, Format(cm.EndDate, "M/d/yy"), "")
                     Exit For
                 End If
             Next
@@ -746,7 +746,7 @@ Public Class ClientContactXXX
         GetMembershipString = ""
         For Each c As ClientContactMembership In mMemberOf
             Dim s As String = ""
-            If c.EndDate <= dNull() Then
+            If c.EndDate <= dNull(Nothing) Then
                 s = Format(c.StartDate, "M/d/yy") & "-[no expiration]"
             ElseIf c.EndDate < Today Then
                 s = "EXPIRED"

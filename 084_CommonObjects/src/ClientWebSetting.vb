@@ -486,7 +486,7 @@ Public Class WebComm
     ''' </summary>
     Public Overloads Function Delete(ByRef eMsg As String) As Boolean
         Dim sSQL As String = ""
-        sSQL = "EXEC DeleteObject " & xNullFunctions.iNull(wc, 1) & ", " & xNullFunctions.iNull(Me.mID, 1) & ", " & xNullFunctions.iNull(gUsr.RefID, 1)
+        sSQL = "EXEC DeleteObject " & xNullFunctions.iNull(mItemType, 1) & ", " & xNullFunctions.iNull(Me.mID, 1) & ", " & xNullFunctions.iNull(gUsr.RefID, 1)
         If Not Globals.DT.ExecuteSQL(sSQL, eMsg) Then
             Return False
         Else

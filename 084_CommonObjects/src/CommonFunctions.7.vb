@@ -95,7 +95,7 @@ Partial Public Class CommonFunctions
             oMgmtCoSetting.AchStatementNote = IIf(IsDBNull(orow("ACHStatementNote")), String.Empty, orow("ACHStatementNote").ToString)
             oMgmtCoSetting.UsePayLease = IIf(IsDBNull(orow("UsePayLease")), False, orow("UsePayLease"))
             oMgmtCoSetting.EnableCentralDisbursing = IIf(IsDBNull(orow("EnableCentralDisbursing")), False, orow("EnableCentralDisbursing"))
-            oMgmtCoSetting.UseCaliberWeb2 = IIf(IsDBNull(orow("UseCaliberWeb2")), False, orow("UseCaliberWeb2"))
+            oMgmtCoSetting.UseTelmeviaWeb2 = IIf(IsDBNull(orow("UseCaliberWeb2")), False, orow("UseCaliberWeb2"))
             ' The same guard applies to dates: a null leaves DateCreated at the new object's
             ' starting value, not at CDate(Nothing).
             If Not IsDBNull(orow("DateCreated")) Then oMgmtCoSetting.DateCreated = CDate(IIf(IsDBNull(orow("DateCreated")), CDate(Nothing), orow("DateCreated")))

@@ -147,22 +147,22 @@ Partial Public Class CommonFunctions
         Else
             'Bank Credential Settings Class
             'Use this to strongly type the Bank Credential Table
-            Dim BCS As New BankCredentialSettings(Credvalues)
+            Dim BCS As New Bank.BankCredentialSettings(Credvalues)
 
 
             For Each row As DataRow In ds.Tables("BCS").Rows
-                Dim cred As New BankCredentialSettings.BankCredentialSetting(row)
-                BCS.kb.Add(cred)
+                Dim cred As New Bank.BankCredentialSettings.BankCredentialSetting(row)
+                BCS.CredentialSettings.Add(cred)
             Next
-            For Each cred As BankCredentialSettings.BankCredentialSetting In BCS.kb
+            For Each cred As Bank.BankCredentialSettings.BankCredentialSetting In BCS.CredentialSettings
                 ' Names are compared as integers through iNull on both sides. If several rows
                 ' share a setting name, the last one read wins.
                 Select Case iNull(cred.SettingName, 0, True)
-                    Case iNull(AdvancedIntegrationCredentialTypes.ClientID, 0, True)
+                    Case iNull(AdvancedIntegrationCredentialTypes.AIMOOClientID, 0, True)
                         ' ClientID and ClientSecret are stored encoded and decoded here, but
                         ' the URL is stored as plain text.
                         ClientID = SharedObjects.Functions.DECRYPT64(cred.SettingValue)
-                    Case iNull(AdvancedIntegrationCredentialTypes.ClientSecret, 0, True)
+                    Case iNull(AdvancedIntegrationCredentialTypes.AIMOOClientSecret, 0, True)
                         ClientSecret = SharedObjects.Functions.DECRYPT64(cred.SettingValue)
                     Case iNull(AdvancedIntegrationCredentialTypes.URL, 0, True)
                         Url = cred.SettingValue

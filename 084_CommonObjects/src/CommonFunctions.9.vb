@@ -253,7 +253,7 @@ Partial Public Class CommonFunctions
             For Each eSettings In email.Settings
                ' The From address is replaced by the configured one only when authentication is
                ' required; otherwise the caller's address is used as given.
-               If eSettings.Type = EmailFactory.Email.Setting.EmailSettingTypes.From Then
+               If eSettings.Type = EmailFactory.Email.Setting.EmailSettingTypes.Alert Then
                   If eSettings.FromAddress <> fromAddress Then
                      ' if not the same as the fromAddress, assume it should be
                      ' set to the value from the utility's email setting
@@ -311,7 +311,7 @@ Partial Public Class CommonFunctions
    Private Shared Function LocalEmailSetting() As EmailFactory.Email
       Dim ret As EmailFactory.Email = Nothing
       Dim EmailSmtpHostID As String = ""
-      DT.SelectScalarString("EXEC GetEmailSMTPHost", EmailSmtpHostID)
+      DT.SelectScalarString("EXEC GetEmailSMTPHost", EmailSmtpHostID, "")
       ret = New EmailFactory.Email(False)
       ret.Load(EmailSmtpHostID)
       If ret.Settings.Count = 0 Then
@@ -335,7 +335,7 @@ Partial Public Class CommonFunctions
    End Function
    Private Shared Function GlobalEmailSetting() As EmailFactory.Email
       Dim EmailSmtpHostID As String = ""
-      DT.SelectScalarString("EXEC GetEmailSMTPHost", EmailSmtpHostID)
+      DT.SelectScalarString("EXEC GetEmailSMTPHost", EmailSmtpHostID, "")
       Dim ret As New EmailFactory.Email(False)
       Dim sql As String = ""
       Dim eMsg As String = ""

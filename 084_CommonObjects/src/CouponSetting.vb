@@ -624,7 +624,7 @@ Public Class CouponSetting
 
         'Declaring global font collection
         Try
-            pfc = GetFont("OCRA____.TTF")
+            pfc = GetFont({"OCRA____.TTF"})
         Catch ex As Exception
             Exit Sub
         End Try
@@ -980,7 +980,7 @@ Public Class CouponSetting
         Dim g As Graphics
 
         Try
-            pfc = GetFont("OCRA____.TTF")
+            pfc = GetFont({"OCRA____.TTF"})
         Catch ex As Exception
             Exit Sub
         End Try

@@ -110,7 +110,7 @@ Public Class CustomFieldCode
         sql = "DELETE FROM LinkCustomFieldCodeToTemplate WHERE CFCID = " & iNull(mFieldCodeID, 1)
         ' All links are removed before the list is reinserted, so templates taken out of Templates
         ' become unlinked. An empty list leaves no links.
-        DT.Delete(sql, eMsg)
+        DT.Delete(sql, eMsg, 0)
 
         ' Each list entry inserts its own row, so a template ID added twice is linked twice.
         For Each i In mTemplates

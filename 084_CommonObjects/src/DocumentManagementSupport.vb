@@ -121,7 +121,7 @@ Public Class DocumentStorageOption
         ' Remove all existing rows for this group first, so each of the two names below ends
         ' up with a single row.
         sql = "DELETE FROM Settings WHERE SettingName LIKE 'Document_Storage_%'"
-        Globals.DT.Delete(sql, ErrorMessage)
+        Globals.DT.Delete(sql, ErrorMessage, 0)
 
         sql = "INSERT INTO Settings (SettingName, SettingValue) VALUES ('Document_Storage_Option', " & AlmeVo.xNullFunctions.iNull(mDocMgmtOption) & ")"
         Globals.DT.Insert(sql, ErrorMessage)

@@ -282,7 +282,7 @@ Public Class GLDeposit
 				.Debit = True
 				.Description = mDescription
 				.PostingDate = mPostingDate
-				.Source = CaliberData.GeneralLedgerEntry.GLSources.Deposit
+				.Source = CaliberData.GeneralLedgerEntry.GLSources.DepositEntry
 				' The source ID is the batch, not the deposit ID.
 				.SourceID = BatchID
 				.TransactionID = GLTransactionID
@@ -297,7 +297,7 @@ Public Class GLDeposit
 				.Debit = False
 				.Description = mDescription
 				.PostingDate = mPostingDate
-				.Source = CaliberData.GeneralLedgerEntry.GLSources.Deposit
+				.Source = CaliberData.GeneralLedgerEntry.GLSources.DepositEntry
 				.SourceID = BatchID
 				.TransactionID = GLTransactionID
 			End With

@@ -112,7 +112,7 @@ Public Class Insurance
             ' Changing the date also refreshes the Expiration display text. Dates at or below
             ' dNull(, 0) show "[no expiration date]" instead of a formatted date. Setting
             ' Expiration directly does not change ExpirationDate.
-            If mExpirationDate <= dNull(, 0) Then
+            If mExpirationDate <= dNull(Nothing, 0) Then
                 mExpiration = "[no expiration date]"
             Else
                 mExpiration = value.ToShortDateString
@@ -332,7 +332,7 @@ Public Class Insurance
         mExpirationDate = dNull(dr("ExpirationDate"))
         ' Fields are assigned directly here, so the setter never runs. This line repeats the
         ' setter's display-text rule to keep Expiration consistent with the loaded date.
-        mExpiration = IIf(mExpirationDate <= dNull(, 0), "[no expiration date]", mExpirationDate.ToShortDateString)
+        mExpiration = IIf(mExpirationDate <= dNull(Nothing, 0), "[no expiration date]", mExpirationDate.ToShortDateString)
         mAmount = decNull(dr("Amount"))
         mDeductible = decNull(dr("Deductible"))
         mHoldPaymentsOnExpiration = bNull(dr("HoldPaymentsOnExpiration"))

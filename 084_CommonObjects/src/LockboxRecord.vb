@@ -6,7 +6,7 @@ Imports SharedObjects.Globals
 ''' One lockbox or bank payment line. Fields start at zero or empty, and PostingDate starts at the
 ''' day the object is built. A RecordID of 0 means Save has not yet stored the line.
 ''' </summary>
-Public Class LockboxRecord
+Partial Public Class LockboxRecord
     Private mRecordID As Integer = 0
     Private mLockboxID As Int64 = 0
     Private mUnitAccountID As Integer = 0

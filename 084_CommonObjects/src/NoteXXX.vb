@@ -28,7 +28,7 @@ Public Class NoteXXX
     Private mRecurring As Boolean = False
     Private mCreatedByName As String
     Private bUseAlertDate As Boolean = False
-    Private mAlertDate As Date = xNullFunctions.dNull()
+    Private mAlertDate As Date = xNullFunctions.dNull(Nothing)
     Private bCreateAlert As Boolean = False
     Private mRoleIDs As List(Of Integer) = Nothing
     Private mUserIDs As List(Of Integer) = Nothing
@@ -469,7 +469,7 @@ Public Class NoteXXX
                     Return False
                 End If
                 ' A reminder needs both the flag and a date later than xNullFunctions.dNull().
-                If bReminder And mReminderDate > xNullFunctions.dNull() Then
+                If bReminder And mReminderDate > xNullFunctions.dNull(Nothing) Then
                     If Not CreateReminder(mReminderDate, erMsg) Then
                         Return False
                     End If

@@ -4,7 +4,6 @@ Imports AlmeVo.Enums
 Imports AlmeVo.BuildParam
 Imports System.Data.OleDb
 Imports AlmeVo.xNullFunctions
-Imports CaliberData.Globals
 ''' <summary>
 ''' A pass, badge or key record for a unit account, saved through SavePassBadgeKey and removed
 ''' through DeleteObject.

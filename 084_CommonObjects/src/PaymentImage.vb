@@ -6,7 +6,6 @@ Imports AlmeVo.GUI
 Imports AlmeVo.xNullFunctions
 Imports Caliber.BankingIntegration
 Imports System.Data.OleDb
-Imports CaliberData.Globals
 Imports System.Reflection
 Imports ThemeTools
 

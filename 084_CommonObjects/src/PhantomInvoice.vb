@@ -65,7 +65,7 @@ Public Class PhantomInvoice
 				gl.Debit = True
 				gl.Description = "Central Disbursement Transfer: "
 				gl.PostingDate = mTransferDate
-				gl.Source = GeneralLedgerEntry.GLSources.CentralDisbursement
+				gl.Source = GeneralLedgerEntry.GLSources.AP
 				gl.TransactionID = xact.TokenID
 				arGLEntries.Add(gl)
 
@@ -77,7 +77,7 @@ Public Class PhantomInvoice
 				gl.Debit = False
 				gl.Description = "Central Disbursement Transfer: "
 				gl.PostingDate = mTransferDate
-				gl.Source = GeneralLedgerEntry.GLSources.CentralDisbursement
+				gl.Source = GeneralLedgerEntry.GLSources.AP
 				gl.TransactionID = mTokenID
 				arGLEntries.Add(gl)
 			Next

@@ -177,7 +177,7 @@ Public Class PicRec
 	Public Property Picture() As Picture
 		Get
 			If mPicture Is Nothing Then
-				mPicture = New Picture(True)
+				mPicture = New Picture()
 			End If
 			Return mPicture
 		End Get

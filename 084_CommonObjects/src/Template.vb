@@ -1179,7 +1179,7 @@ Imports StaticObjects.Classes
         If mDSFC Is Nothing Then
             mDSFC = New DataSet
             sel = "SELECT ID, Code FROM FieldCodes"
-            Globals.DT.SelectFill(sel, "FC", mDSFC)
+            Globals.DT.SelectFill(sel, "FC", mDSFC, "")
         End If
         If fc.StartsWith("[CF_") Then
             Return fc
@@ -1204,7 +1204,7 @@ Imports StaticObjects.Classes
             If mDSTFC Is Nothing Then
                 mDSTFC = New DataSet
                 sel = "EXEC LoadTemplateFieldCodes " & xNullFunctions.iNull(TemplateID, 1)
-                Globals.DT.SelectFill(sel, "TFC", mDSTFC)
+                Globals.DT.SelectFill(sel, "TFC", mDSTFC, "")
             End If
             Dim drs() As DataRow = mDSTFC.Tables("TFC").Select("ID=" & xNullFunctions.iNull(id, 1))
             For x As Integer = 0 To drs.Length - 1
@@ -1252,7 +1252,7 @@ Imports StaticObjects.Classes
         If mDSFC Is Nothing Then
             mDSFC = New DataSet
             sel = "SELECT ID, Code FROM FieldCodes"
-            Globals.DT.SelectFill(sel, "FC", mDSFC)
+            Globals.DT.SelectFill(sel, "FC", mDSFC, "")
         End If
 
         ind = 0

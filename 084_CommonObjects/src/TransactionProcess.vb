@@ -366,7 +366,7 @@ Public Class TransactionProcess
                 If (Not bSuccess) Then
                     bSuccess = localDT.ValidateAndConfirmToken(mTokenID, (_accountingBasis = AccountingBasis.Cash), erMsg)
                     If (Not bSuccess) Then
-                        Dim dt As New TelmeviaData.Data(New TelmeviaData.ConnectionParameters(localDT.ConnectionString, localDT.URL, localDT.ConnectionType, SharedObjects.Globals.gUsr.RefID))
+                        Dim dt As New TelmeviaData.Data(New TelmeviaData.ConnectionParameters(localDT.ConnectionString, localDT.URL, localDT.ConnectionType, SharedObjects.Globals.gUsr))
                         bSuccess = dt.ValidateAndConfirmToken(mTokenID, (_accountingBasis = AccountingBasis.Cash), erMsg)
                     End If
                 End If

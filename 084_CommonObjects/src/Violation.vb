@@ -1692,7 +1692,7 @@ Public Class Violation
                                                 .Description = aret.Description
                                                 .PostingCode = aret.PostingCode
                                                 .PostingDate = Microsoft.VisualBasic.Today
-                                                .Source = GeneralLedgerEntry.GLSources.AR_Txn
+                                                .Source = GeneralLedgerEntry.GLSources.AR
                                                 If Not .PostAR(dt, 0, eMsg, False) Then
                                                     ' Answering No ends Duplicate with False, but the
                                                     ' new violation saved above stays stored. Answering

@@ -107,7 +107,7 @@ Public Class frmAlternateStatuses
          ElseIf (Me.mCurrActionType = StatusActionType.Edit) Then
             ' The entry changed is whichever one is selected when Save is clicked.
             Dim oEditStatus As AlternateStatus = Me.lstStatuses.SelectedItem
-            oEditStatus.StatusText = Me.txtStatus.Text
+            oEditStatus.Status = Me.txtStatus.Text
             If (Not oEditStatus.Save(sResp)) Then
                MsgBox(sResp, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
                Exit Sub

@@ -38,13 +38,13 @@ Public Class frmHomeownerActivityReportOpts
         lblCostCenters.Visible = bShowCostCenters
 
         If bShowCostCenters = True Then
-            Me.Size = New Drawing.Size(307, 354)
+            Me.Size = New System.Drawing.Size(307, 354)
             ' Without a Bottom anchor the grid keeps its height on resize and stays above the cost
             ' center row.
             dgTAccts.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
             LoadCostCenters()
         Else
-            Me.Size = New Drawing.Size(307, 295)
+            Me.Size = New System.Drawing.Size(307, 295)
             dgTAccts.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right Or AnchorStyles.Bottom
         End If
     End Sub
@@ -54,7 +54,7 @@ Public Class frmHomeownerActivityReportOpts
         Dim ds As New DataSet
 
         sSQL = "EXEC LoadClientTransactionAccounts " & xNullFunctions.iNull(mClientID, 1)
-        Globals.DT.SelectFill(sSQL, "TA", ds)
+        Globals.DT.SelectFill(sSQL, "TA", ds, "")
 
         ' Skips deleted links and sorts rows by account name.
         For Each dr As DataRow In ds.Tables("TA").Select("LinkIsDeleted = 0 OR LinkIsDeleted IS NULL", "TAcctName")

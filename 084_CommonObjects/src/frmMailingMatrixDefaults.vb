@@ -38,24 +38,24 @@ Public Class frmMailingMatrixDefaults
                 Dim ldgr As New DataGridViewRow
                 larrMM.Add(lMailingMatrix)
                 'first contact type
-                Dim lcontactDefault As New MailMatrixDefaultByType(MMContactDefaultTypes.PrimaryOwner, xNullFunctions.iNull(ldr.Item("MailingMatrixID"), 0, xNullFunctions.vbZeroLen.NullIsZero))
+                Dim lcontactDefault As New MailMatrixDefaultByType(MMContactDefaultTypes.PrimaryOwner, xNullFunctions.iNull(ldr.Item("MailingMatrixID"), 0, False))
                 ' Populate runs once for each matching MMD row. When no row matches, the entry
                 ' keeps whatever its constructor set.
-                For Each ldrContactDefault As DataRow In lds.Tables("MMD").Select("CorrespondenceTypeID = " & xNullFunctions.iNull(lMailingMatrix.MailingMatrixID, 1, xNullFunctions.vbZeroLen.NullIsZero) & " AND ContactType = " & xNullFunctions.iNull(lcontactDefault.MailingMatrixContactType, 1, xNullFunctions.vbZeroLen.NullIsZero))
+                For Each ldrContactDefault As DataRow In lds.Tables("MMD").Select("CorrespondenceTypeID = " & xNullFunctions.iNull(lMailingMatrix.MailingMatrixID, 1, False) & " AND ContactType = " & xNullFunctions.iNull(lcontactDefault.MailingMatrixContactType, 1, False))
 
                     lcontactDefault.Populate(ldrContactDefault)
 
                 Next
                 lMailingMatrix.ContactDefaultTypes.Add(lcontactDefault)
-                lcontactDefault = New MailMatrixDefaultByType(MMContactDefaultTypes.Owner, xNullFunctions.iNull(ldr.Item("MailingMatrixID"), 0, xNullFunctions.vbZeroLen.NullIsZero))
-                For Each ldrContactDefault As DataRow In lds.Tables("MMD").Select("CorrespondenceTypeID = " & xNullFunctions.iNull(lMailingMatrix.MailingMatrixID, 1, xNullFunctions.vbZeroLen.NullIsZero) & " AND ContactType = " & xNullFunctions.iNull(lcontactDefault.MailingMatrixContactType, 1, xNullFunctions.vbZeroLen.NullIsZero))
+                lcontactDefault = New MailMatrixDefaultByType(MMContactDefaultTypes.Owner, xNullFunctions.iNull(ldr.Item("MailingMatrixID"), 0, False))
+                For Each ldrContactDefault As DataRow In lds.Tables("MMD").Select("CorrespondenceTypeID = " & xNullFunctions.iNull(lMailingMatrix.MailingMatrixID, 1, False) & " AND ContactType = " & xNullFunctions.iNull(lcontactDefault.MailingMatrixContactType, 1, False))
 
                     lcontactDefault.Populate(ldrContactDefault)
 
                 Next
                 lMailingMatrix.ContactDefaultTypes.Add(lcontactDefault)
-                lcontactDefault = New MailMatrixDefaultByType(MMContactDefaultTypes.NonOwner, xNullFunctions.iNull(ldr.Item("MailingMatrixID"), 0, xNullFunctions.vbZeroLen.NullIsZero))
-                For Each ldrContactDefault As DataRow In lds.Tables("MMD").Select("CorrespondenceTypeID = " & xNullFunctions.iNull(lMailingMatrix.MailingMatrixID, 1, xNullFunctions.vbZeroLen.NullIsZero) & " AND ContactType = " & xNullFunctions.iNull(lcontactDefault.MailingMatrixContactType, 1, xNullFunctions.vbZeroLen.NullIsZero))
+                lcontactDefault = New MailMatrixDefaultByType(MMContactDefaultTypes.NonOwner, xNullFunctions.iNull(ldr.Item("MailingMatrixID"), 0, False))
+                For Each ldrContactDefault As DataRow In lds.Tables("MMD").Select("CorrespondenceTypeID = " & xNullFunctions.iNull(lMailingMatrix.MailingMatrixID, 1, False) & " AND ContactType = " & xNullFunctions.iNull(lcontactDefault.MailingMatrixContactType, 1, False))
 
                     lcontactDefault.Populate(ldrContactDefault)
 

@@ -21,7 +21,7 @@ Public Class frmOwnerSelect
             ar.Add(s.Address)
             ar.Add(s.AccountNumber)
             Dim Row As New ControlsLib.DJDataGridViewRow
-            Row.CreateCells(Me.dgOwners, s.Address, s.AccountNumber)
+            Row.CreateCells(Me.dgOwners, New Object() {s.Address, s.AccountNumber})
             ' Keeps the OwnerSelection on the row so the Select handler can read ContactID back
             ' from it.
             Row.Tag = s

@@ -335,7 +335,7 @@ Public Class frmViolationReportOptions
         lt.Value = 0
         cboInspectors.Items.Add(lt)
         '----- Load the inspectors within the associated combobox
-        s_SQL = "EXEC " & sSpName & " " & xNullFunctions.iNull(gUsr.RefID, ivAllowEmptyAsZero:=True)
+        s_SQL = "EXEC " & sSpName & " " & xNullFunctions.iNull(gUsr.RefID, AllowNull:=False)
         DT.SelectFill(s_SQL, "E", ds_Temp, s_Message)
         For Each dr_Temp As DataRow In ds_Temp.Tables("E").Rows
             lt = New ListItem
@@ -390,10 +390,10 @@ Public Class frmViolationReportOptions
         Dim reportFilters As String
         If _clientId = 0 Then
             If _divisionId <> 0 Then
-                reportFilters = " AND d.DivisionID = " & xNullFunctions.iNull(_divisionId, ivAllowEmptyAsZero:=True)
+                reportFilters = " AND d.DivisionID = " & xNullFunctions.iNull(_divisionId, AllowNull:=False)
             End If
         Else
-            reportFilters = " AND c.ClientID = " & xNullFunctions.iNull(_clientId, ivAllowEmptyAsZero:=True)
+            reportFilters = " AND c.ClientID = " & xNullFunctions.iNull(_clientId, AllowNull:=False)
         End If
         ' Loading categories also fills the item list through the selection handler.
         LoadCategories(bViolation:=False)
@@ -422,7 +422,7 @@ Public Class frmViolationReportOptions
             If cboCategories.SelectedIndex = 0 Then
                 cboItems.Enabled = False
             Else
-                s_SQL = "EXEC LoadMasterKBItems " & xNullFunctions.iNull(lt.Value, ivAllowEmptyAsZero:=True)
+                s_SQL = "EXEC LoadMasterKBItems " & xNullFunctions.iNull(lt.Value, AllowNull:=False)
                 DT.SelectFill(s_SQL, "Items", ds_Temp, s_Message)
                 For Each dr_Temp As DataRow In ds_Temp.Tables("Items").Rows
                     lt2 = New ListItem

@@ -145,7 +145,7 @@ namespace APFunctions
             return GLDebitEntry(oPayment, oPayment.Amount, iCostCenterID);
         }
         
-        private Abstracts.GL.GLRecordABS GLDebitEntry(Abstracts.AP.APCentralDisbursementInvoiceABS oCDInvoice, Abstracts.AP.Payments.PaymentABS oPayment)
+        public Abstracts.GL.GLRecordABS GLDebitEntry(Abstracts.AP.APCentralDisbursementInvoiceABS oCDInvoice, Abstracts.AP.Payments.PaymentABS oPayment)
         {
             return GLEntry(oCDInvoice.APAccount, oPayment.PaymentDate, oCDInvoice.ClientID, (int)APEnums.GLSources.AP, oCDInvoice.Amount, oPayment.Payee.DisplayName,
                             "", Description(null, null, oPayment), "", 0, true, false);
@@ -188,7 +188,7 @@ namespace APFunctions
         /// Builds the debit side of a payment. There is one entry per grouping key, and all entries
         /// are stamped with the given transaction ID.
         /// </summary>
-        private List<Abstracts.GL.GLRecordABS> GLDebitEntries(Abstracts.AP.Payments.PaymentABS oPayment, int iTransactionID)
+        public List<Abstracts.GL.GLRecordABS> GLDebitEntries(Abstracts.AP.Payments.PaymentABS oPayment, int iTransactionID)
         {
             var entries = new List<Abstracts.GL.GLRecordABS>();
             LoadFunctionsBusiness loadBusiness = new LoadFunctionsBusiness(UserConnection);
@@ -315,7 +315,7 @@ namespace APFunctions
             }
         }
 
-        private List<Abstracts.GL.GLRecordABS> GLDebitExpenseEntries(Abstracts.AP.APInvoiceAbs oInvoice, Abstracts.AP.APInvoiceLineItemAbs[] oLineItems, Abstracts.General.AccountDisplayObjABS oAccount, DateTime dtPostingDate, int iTransactionID)
+        public List<Abstracts.GL.GLRecordABS> GLDebitExpenseEntries(Abstracts.AP.APInvoiceAbs oInvoice, Abstracts.AP.APInvoiceLineItemAbs[] oLineItems, Abstracts.General.AccountDisplayObjABS oAccount, DateTime dtPostingDate, int iTransactionID)
         {
             if (oInvoice == null || oInvoice.InvoiceDetails == null || oInvoice.InvoiceDetails.Payee == null)
             {
@@ -451,7 +451,7 @@ namespace APFunctions
             return entries;
         }
 
-        private List<Abstracts.GL.GLRecordABS> GLCreditExpenseEntries(Abstracts.AP.APInvoiceAbs oInvoice, Abstracts.AP.APInvoiceLineItemAbs[] oLineItems, Abstracts.General.AccountDisplayObjABS oAccount, DateTime dtPostingDate, int iTransactionID)
+        public List<Abstracts.GL.GLRecordABS> GLCreditExpenseEntries(Abstracts.AP.APInvoiceAbs oInvoice, Abstracts.AP.APInvoiceLineItemAbs[] oLineItems, Abstracts.General.AccountDisplayObjABS oAccount, DateTime dtPostingDate, int iTransactionID)
         {
             if (oInvoice == null || oInvoice.InvoiceDetails == null || oInvoice.InvoiceDetails.Payee == null)
             {
@@ -1402,7 +1402,7 @@ namespace APFunctions
             int remainingNumber = iAllowedAccountsBinary;
             // Walks the mask from the 2048 bit down to the 1 bit. It subtracts each set bit and
             // stops as soon as a set bit equals the payment type's bit. Example: a mask of 522
-            // (512 + 8 + 2) allows CentralDisbursement, CreditCard and Check, but not Cash,
+            // (512 + 8 + 2) allows CentralDisbursing, CreditCard and Check, but not Cash,
             // because 1 is no longer left once 512, 8 and 2 are taken off.
             int curr = 2048;
             while (curr > 0)

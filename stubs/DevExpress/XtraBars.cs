@@ -163,11 +163,16 @@ namespace DevExpress.XtraBars
         IEnumerator<Bar> IEnumerable<Bar>.GetEnumerator() { foreach (Bar b in List) yield return b; }
     }
 
+    [Flags]
+    public enum BarCanDockStyle { None = 0, Floating = 1, Left = 2, Top = 4, Right = 8, Bottom = 16, Standalone = 32, All = 63 }
+
     public class BarManagerItems : CollectionBase, IEnumerable<BarItem>
     {
         readonly BarManager manager;
         internal BarManagerItems(BarManager manager) { this.manager = manager; }
         public BarItem this[int index] => (BarItem)List[index];
+        /// <summary>The item of that Name, or null.</summary>
+        public BarItem this[string name] { get { foreach (BarItem b in List) if (b.Name == name) return b; return null; } }
         public int Add(BarItem item) { item.Manager = manager; return List.Contains(item) ? List.IndexOf(item) : List.Add(item); }
         public void AddRange(BarItem[] items) { foreach (var i in items) Add(i); }
         public void Remove(BarItem item) => List.Remove(item);
@@ -204,6 +209,8 @@ namespace DevExpress.XtraBars
         public LinksInfo LinksPersistInfo { get; } = new LinksInfo();
         public BarManager Manager { get => manager; set { manager = value; if (value != null && !value.Bars.Contains(this)) value.Bars.Add(this); Place(); } }
         public BarDockStyle DockStyle { get => dockStyle; set { dockStyle = value; Place(); } }
+        /// <summary>The sides the bar may dock to.</summary>
+        public BarCanDockStyle CanDockStyle { get; set; } = BarCanDockStyle.All;
         void Place()
         {
             Strip.Parent?.Controls.Remove(Strip);
@@ -283,7 +290,12 @@ namespace DevExpress.XtraBars
         IEnumerator IEnumerable.GetEnumerator() => list.GetEnumerator();
     }
 
-    public class ImageUri { public string Uri { get; set; } = ""; }
+    public class ImageUri
+    {
+        public string Uri { get; set; } = "";
+        /// <summary>A Designer may set the URI as plain text.</summary>
+        public static implicit operator ImageUri(string uri) => new ImageUri { Uri = uri ?? "" };
+    }
 
     public class BarItemImageOptions
     {
@@ -312,6 +324,8 @@ namespace DevExpress.XtraBars
         public ImageUri ImageUri { get; } = new ImageUri();
         public BarItemLinkAlignment Alignment { get; set; }
         public BarItemPaintStyle PaintStyle { get; set; }
+        public DevExpress.XtraEditors.Controls.BorderStyles Border { get; set; }
+        public bool AllowRightClickInMenu { get; set; } = true;
         public KeyShortcut ItemShortcut { get; set; }
         public SuperToolTip SuperTip { get; set; }
         public string Description { get; set; }
@@ -384,6 +398,7 @@ namespace DevExpress.XtraBars
         public BarCheckItem() { }
         public BarCheckItem(BarManager manager, bool check) { this.check = check; manager?.Items.Add(this); }
         public event ItemClickEventHandler CheckedChanged;
+        public bool BindableChecked { get => Checked; set => Checked = value; }
         public bool Checked
         {
             get => check;
@@ -395,10 +410,17 @@ namespace DevExpress.XtraBars
     /// <summary>A caption-only item (a ToolStripLabel).</summary>
     public class BarStaticItem : BarItem
     {
+        StringAlignment textAlignment = StringAlignment.Near;
         public BarStaticItem() { }
+        public StringAlignment TextAlignment
+        {
+            get => textAlignment;
+            set { textAlignment = value; foreach (var l in Links) if (l.ToolItem != null) l.ToolItem.TextAlign = Align(value); }
+        }
+        static ContentAlignment Align(StringAlignment a) => a == StringAlignment.Far ? ContentAlignment.MiddleRight : a == StringAlignment.Center ? ContentAlignment.MiddleCenter : ContentAlignment.MiddleLeft;
         internal override ToolStripItem CreateToolItem(BarItemLink link)
         {
-            var t = new ToolStripLabel();
+            var t = new ToolStripLabel { TextAlign = Align(textAlignment) };
             t.Click += (s, e) => PerformClick(link);
             return t;
         }

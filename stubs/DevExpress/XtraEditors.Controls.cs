@@ -24,6 +24,7 @@ namespace DevExpress.XtraEditors.Controls
     {
         public Image Image { get; set; }
         public ImageLocation Location { get; set; }
+        public DevExpress.XtraBars.ImageUri ImageUri { get; } = new DevExpress.XtraBars.ImageUri();
     }
 
     /// <summary>A button shown at the side of a ButtonEdit.</summary>
@@ -69,6 +70,10 @@ namespace DevExpress.XtraEditors.Controls
         public KeyShortcut Shortcut { get; set; }
         public AppearanceObject Appearance { get; } = new AppearanceObject();
         public int Index => Collection == null ? -1 : Collection.IndexOf(this);
+        public EditorButtonImageOptions ImageOptions { get; } = new EditorButtonImageOptions();
+        /// <summary>Raised when the button is clicked in an editor.</summary>
+        public event EventHandler Click;
+        internal void RaiseClick(object editor) => Click?.Invoke(editor, EventArgs.Empty);
 
         /// <summary>Text a WinForms button shows for this kind.</summary>
         internal string DisplayText()

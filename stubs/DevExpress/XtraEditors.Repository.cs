@@ -21,6 +21,7 @@ namespace DevExpress.XtraEditors.Repository
         }
         public string Name { get; set; } = "";
         public BaseEdit OwnerEdit { get; internal set; }
+        public LookAndFeel.UserLookAndFeel LookAndFeel { get; } = new LookAndFeel.UserLookAndFeel(null);
         public virtual string EditorTypeName => "BaseEdit";
         public bool ReadOnly { get => readOnly; set { readOnly = value; OnPropertiesChanged(); } }
         public bool AutoHeight { get; set; } = true;
@@ -145,6 +146,7 @@ namespace DevExpress.XtraEditors.Repository
 
     public class RepositoryItemPopupBase : RepositoryItemButtonEdit
     {
+        public DefaultBoolean AllowDropDownWhenReadOnly { get; set; }
         public RepositoryItemPopupBase() { Buttons.Add(new EditorButton(ButtonPredefines.Combo)); }
         public override string EditorTypeName => "PopupBaseEdit";
         public ShowDropDown ShowDropDown { get; set; }
@@ -206,7 +208,9 @@ namespace DevExpress.XtraEditors.Repository
         public DefaultBoolean ShowToday { get; set; }
         public bool ShowClear { get; set; } = true;
         public DefaultBoolean VistaDisplayMode { get; set; }
-        public DefaultBoolean AllowDropDownWhenReadOnly { get; set; }
+        public new DefaultBoolean AllowDropDownWhenReadOnly { get; set; }
+        /// <summary>Named mask settings (MaskManagerType, useAdvancingCaret ...), kept as set.</summary>
+        public MaskSettingsCollection MaskSettings { get; } = new MaskSettingsCollection();
         public DefaultBoolean AllowNullInput { get; set; }
         public DefaultBoolean VistaEditTime { get; set; }
         public DefaultBoolean ShowWeekNumbers { get; set; }
@@ -326,6 +330,23 @@ namespace DevExpress.XtraEditors.Repository
         public bool Contains(RepositoryItem item) => List.Contains(item);
         public void Remove(RepositoryItem item) => List.Remove(item);
     }
+}
+
+namespace DevExpress.XtraEditors.Repository
+{
+    /// <summary>An editor's mask settings by name.</summary>
+    public class MaskSettingsCollection
+    {
+        readonly System.Collections.Generic.Dictionary<string, object> values = new System.Collections.Generic.Dictionary<string, object>();
+        public void Set(string name, object value) => values[name] = value;
+        public object Get(string name) => values.TryGetValue(name, out var v) ? v : null;
+    }
+}
+
+namespace DevExpress.Data.Mask
+{
+    /// <summary>The mask manager a date editor's MaskSettings name for date/time masks.</summary>
+    public class DateTimeMaskManager { }
 }
 
 namespace DevExpress.XtraEditors.Mask

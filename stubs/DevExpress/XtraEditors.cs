@@ -276,6 +276,7 @@ namespace DevExpress.XtraEditors
             var e = new ButtonPressedEventArgs(button);
             OnButtonPressed(e);
             OnClickButton(e);
+            button.RaiseClick(this);
         }
         protected virtual void OnButtonPressed(ButtonPressedEventArgs e)
         {
@@ -558,8 +559,13 @@ namespace DevExpress.XtraEditors
     }
 
     /// <summary>A check box editor: EditValue is ValueChecked / ValueUnchecked of its properties.</summary>
-    public class CheckEdit : BaseEdit
+    /// <summary>Base of the check editors.</summary>
+    public class BaseCheckEdit : BaseEdit { }
+
+    public class CheckEdit : BaseCheckEdit
     {
+        /// <summary>Inside a layout control the editor keeps the size its item gives it.</summary>
+        public bool AutoSizeInLayoutControl { get; set; }
         readonly CheckBox box;
         bool syncing;
         public CheckEdit()
@@ -645,6 +651,13 @@ namespace DevExpress.XtraEditors
         static readonly Regex Href = new Regex(@"<href\s*=\s*([^>]*)>(.*?)</href>", RegexOptions.IgnoreCase | RegexOptions.Singleline);
         string rawText = "";
         public HyperlinkLabelControl() { Cursor = Cursors.Hand; ForeColor = SystemColors.HotTrack; }
+        LinkBehavior linkBehavior;
+        /// <summary>NeverUnderline and HoverUnderline draw the text without an underline.</summary>
+        public LinkBehavior LinkBehavior
+        {
+            get => linkBehavior;
+            set { linkBehavior = value; Font = new Font(Font, value == LinkBehavior.AlwaysUnderline || value == LinkBehavior.SystemDefault ? Font.Style | FontStyle.Underline : Font.Style & ~FontStyle.Underline); }
+        }
         public event HyperlinkClickEventHandler HyperlinkClick;
         public override string Text
         {
@@ -672,6 +685,7 @@ namespace DevExpress.XtraEditors
         public object ImageList { get; set; }
         public int ImageIndex { get; set; } = -1;
         public Image SvgImage { get; set; }
+        public DevExpress.XtraBars.ImageUri ImageUri { get; set; } = new DevExpress.XtraBars.ImageUri();
     }
 
     /// <summary>A push button built on the WinForms Button.</summary>
@@ -837,9 +851,9 @@ namespace DevExpress.XtraEditors
             box.FormattingEnabled = true;
             box.Format += (s, e) =>
             {
-                if (CustomItemDisplayText == null || !(e.ListItem is CheckedListBoxItem i)) return;
-                var a = new CustomItemDisplayTextEventArgs(i, i.Value, Convert.ToString(e.Value));
-                CustomItemDisplayText(this, a);
+                if (!(e.ListItem is CheckedListBoxItem i)) return;
+                var a = new CustomItemDisplayTextEventArgs(i, i.Value, i.ToString());
+                CustomItemDisplayText?.Invoke(this, a);
                 e.Value = a.DisplayText;
             };
             box.Click += (s, e) => OnClick(e);
@@ -891,7 +905,12 @@ namespace DevExpress.XtraEditors
         public void UnCheckAll() { foreach (CheckedListBoxItem i in Items) i.CheckState = CheckState.Unchecked; }
         public object GetItemValue(int index) => Items[index].Value;
         public string GetItemText(int index) => Items[index].ToString();
+        /// <summary>The item (a CheckedListBoxItem) at the index.</summary>
+        public object GetItem(int index) => Items[index];
         public void ClearSelected() => box.ClearSelected();
+        /// <summary>The values of the checked items, in list order.</summary>
+        public System.Collections.Generic.List<object> CheckedItems => CheckedItemsValues();
+        public int CheckedItemsCount => CheckedItemsValues().Count;
         public System.Collections.Generic.List<object> CheckedItemsValues()
         {
             var l = new System.Collections.Generic.List<object>();

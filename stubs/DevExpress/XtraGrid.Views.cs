@@ -74,6 +74,7 @@ namespace DevExpress.XtraGrid.Views.Base
         public void SaveLayoutToStream(Stream stream) { }
         public void RestoreLayoutFromStream(Stream stream) { }
         public virtual void Invalidate() => GridControl?.Invalidate();
+        public bool Focus() => GridControl != null && GridControl.Focus();
         public bool IsDesignMode => GridControl != null && GridControl.Site != null && GridControl.Site.DesignMode;
     }
 
@@ -104,6 +105,7 @@ namespace DevExpress.XtraGrid.Views.Base
         public event CustomColumnSortEventHandler CustomColumnSort;
         public event RowFilterEventHandler CustomRowFilter;
         public event EventHandler ColumnFilterChanged;
+        public event EventHandler RowCountChanged;
         public event EventHandler StartSorting;
         public event EventHandler EndSorting;
         public event SubstituteSortInfoEventHandler SubstituteSortInfo;
@@ -207,6 +209,7 @@ namespace DevExpress.XtraGrid.Views.Base
         internal void Rebuild(bool resetFocus)
         {
             int prevFocusedSource = focused >= 0 && focused < rows.Count ? rows[focused] : -1;
+            int prevCount = rows.Count;
             var selSources = selected.Where(h => h >= 0 && h < rows.Count).Select(h => rows[h]).ToList();
             rows.Clear();
             var server = DataSource as VirtualServerModeSource;
@@ -236,6 +239,7 @@ namespace DevExpress.XtraGrid.Views.Base
             if (focused >= 0 && !selected.Contains(focused) && !OptionsSelection.MultiSelect) { selected.Clear(); selected.Add(focused); }
             ShowFocus();
             if (prev != focused || resetFocus) FocusedRowChanged?.Invoke(this, new FocusedRowChangedEventArgs(prev, focused));
+            if (prevCount != rows.Count) RowCountChanged?.Invoke(this, EventArgs.Empty);
         }
         /// <summary>A server-mode source filters and sorts itself: hands it the active filter and the sorted
         /// columns, and reloads it when they changed. True when it was reloaded.</summary>
@@ -323,6 +327,10 @@ namespace DevExpress.XtraGrid.Views.Base
         public bool IsDataRow(int rowHandle) => IsValidRowHandle(rowHandle);
         public bool IsNewItemRow(int rowHandle) => rowHandle == GridControl.NewItemRowHandle;
         public int GetDataSourceRowIndex(int rowHandle) => IsValidRowHandle(rowHandle) ? rows[rowHandle] : -1;
+        public int ViewRowHandleToDataSourceIndex(int rowHandle) => GetDataSourceRowIndex(rowHandle);
+        ViewFilter viewFilter;
+        /// <summary>The view's filter; its NonColumnFilter is the ActiveFilterString.</summary>
+        public ViewFilter ActiveFilter => viewFilter ?? (viewFilter = new ViewFilter(this));
         public int GetRowHandle(int dataSourceIndex) { int h = rows.IndexOf(dataSourceIndex); return h < 0 ? GridControl.InvalidRowHandle : h; }
         public int GetVisibleIndex(int rowHandle) => IsValidRowHandle(rowHandle) ? rowHandle : -1;
         public int GetVisibleRowHandle(int visibleIndex) => IsValidRowHandle(visibleIndex) ? visibleIndex : GridControl.InvalidRowHandle;
@@ -654,8 +662,22 @@ namespace DevExpress.XtraGrid.Views.Base
                 w.WriteLine("</table>");
             }
         }
+        public void ExportToHtml(Stream stream)
+        {
+            var path = Path.GetTempFileName();
+            try { ExportToHtml(path); var b = File.ReadAllBytes(path); stream.Write(b, 0, b.Length); }
+            finally { File.Delete(path); }
+        }
         public void ExportToXlsx(string path) => ExportToText(path, ",");
         public void ExportToCsv(string path) => ExportToText(path, ",");
+    }
+
+    public class ViewFilter
+    {
+        readonly ColumnView view;
+        internal ViewFilter(ColumnView view) { this.view = view; }
+        public string NonColumnFilter { get => view.ActiveFilterString; set => view.ActiveFilterString = value; }
+        public void Clear() => view.ActiveFilterString = "";
     }
 
     public class ColumnViewOptionsBehavior
@@ -685,6 +707,12 @@ namespace DevExpress.XtraGrid.Views.Base
         public bool UseIndicatorForSelection { get; set; } = true;
         public GridMultiSelectMode MultiSelectMode { get; set; }
         public bool InvertSelection { get; set; }
+        public int CheckBoxSelectorColumnWidth { get; set; }
+    }
+
+    public class GridOptionsDetail
+    {
+        public bool EnableMasterViewMode { get; set; } = true;
     }
 
     public class ColumnViewOptionsFind
@@ -846,6 +874,29 @@ namespace DevExpress.XtraGrid.Views.Grid
     public enum NewItemRowPosition { None = 0, Top, Bottom }
     public enum GridMultiSelectMode { RowSelect = 0, CellSelect, CheckBoxRowSelect }
     public enum GridMenuType { User = 0, Summary, Column, Group, Row }
+    public enum GroupFooterShowMode { Hidden = 0, VisibleIfExpanded, VisibleAlways }
+
+    public class GridOptionsFilter
+    {
+        public DefaultBoolean AllowAutoFilterConditionChange { get; set; }
+        public bool AllowFilterEditor { get; set; } = true;
+    }
+
+    public class OptionsColumnLayout
+    {
+        public bool AddNewColumns { get; set; } = true;
+        public bool RemoveOldColumns { get; set; } = true;
+    }
+
+    public class OptionsLayoutGrid
+    {
+        public OptionsColumnLayout Columns { get; } = new OptionsColumnLayout();
+    }
+
+    public class GridOptionsClipboard
+    {
+        public DevExpress.Export.PasteMode PasteMode { get; set; }
+    }
 
     public class GridOptionsView
     {
@@ -864,6 +915,7 @@ namespace DevExpress.XtraGrid.Views.Grid
         public DefaultBoolean ShowVerticalLines { get; set; }
         public DefaultBoolean ShowHorizontalLines { get; set; }
         public NewItemRowPosition NewItemRowPosition { get; set; }
+        public GroupFooterShowMode GroupFooterShowMode { get; set; }
     }
 
     public class GridOptionsCustomization
@@ -874,10 +926,12 @@ namespace DevExpress.XtraGrid.Views.Grid
         public bool AllowQuickHideColumns { get; set; } = true;
         public bool AllowSort { get; set; } = true;
         public bool AllowFilter { get; set; } = true;
+        public DevExpress.Utils.Controls.SnapMode CustomizationFormSnapMode { get; set; }
     }
 
     public class GridOptionsMenu
     {
+        public bool ShowAutoFilterRowItem { get; set; } = true;
         public bool EnableColumnMenu { get; set; } = true;
         public bool EnableFooterMenu { get; set; } = true;
         public bool EnableGroupPanelMenu { get; set; } = true;
@@ -891,8 +945,15 @@ namespace DevExpress.XtraGrid.Views.Grid
         public GridView() { }
         public GridView(GridControl grid) : base(grid) { }
         public GridOptionsView OptionsView { get; } = new GridOptionsView();
+        public GridOptionsDetail OptionsDetail { get; } = new GridOptionsDetail();
         public GridOptionsCustomization OptionsCustomization { get; } = new GridOptionsCustomization();
         public GridOptionsMenu OptionsMenu { get; } = new GridOptionsMenu();
+        public GridOptionsFilter OptionsFilter { get; } = new GridOptionsFilter();
+        public OptionsLayoutGrid OptionsLayout { get; } = new OptionsLayoutGrid();
+        public GridOptionsClipboard OptionsClipboard { get; } = new GridOptionsClipboard();
+        GridColumn autoFill;
+        /// <summary>The column that takes the width the other columns leave.</summary>
+        public GridColumn AutoFillColumn { get => autoFill; set { autoFill = value; LayoutChanged(); } }
         public DrawFocusRectStyle FocusRectStyle { get; set; }
         public int RowHeight { get => rowHeight; set { rowHeight = value; if (GridControl != null && value > 0) GridControl.Grid.RowTemplate.Height = value; } }
         public Form CustomizationForm { get; private set; }
@@ -973,6 +1034,8 @@ namespace DevExpress.XtraGrid.Views.Grid
             g.AutoSizeColumnsMode = OptionsView.ColumnAutoWidth ? DataGridViewAutoSizeColumnsMode.Fill : DataGridViewAutoSizeColumnsMode.None;
             g.CellBorderStyle = OptionsView.ShowVerticalLines == DefaultBoolean.False ? DataGridViewCellBorderStyle.SingleHorizontal : DataGridViewCellBorderStyle.Single;
             if (rowHeight > 0) g.RowTemplate.Height = rowHeight;
+            if (autoFill != null && !OptionsView.ColumnAutoWidth)
+                foreach (DataGridViewColumn dc in g.Columns) dc.AutoSizeMode = dc.Tag == autoFill ? DataGridViewAutoSizeColumnMode.Fill : DataGridViewAutoSizeColumnMode.NotSet;
             g.AlternatingRowsDefaultCellStyle.BackColor = OptionsView.EnableAppearanceOddRow && Appearance.OddRow.Options.UseBackColor ? Appearance.OddRow.BackColor : Color.Empty;
         }
         void Hook(GridControl grid)

@@ -21,9 +21,28 @@ namespace DevExpress.XtraEditors
     public interface IStyleController { }
 }
 
+namespace DevExpress.XtraLayout.Utils
+{
+    /// <summary>Space inside a layout item around its control: left, top, right, bottom.</summary>
+    public struct Padding
+    {
+        public Padding(int all) : this(all, all, all, all) { }
+        public Padding(int left, int right, int top, int bottom) { Left = left; Right = right; Top = top; Bottom = bottom; }
+        public int Left { get; set; }
+        public int Right { get; set; }
+        public int Top { get; set; }
+        public int Bottom { get; set; }
+    }
+}
+
 namespace DevExpress.XtraLayout
 {
     public enum SizeConstraintsType { Default = 0, SupportHorzAlignment, Custom }
+
+    public class OptionsCustomizationForm
+    {
+        public Rectangle DesignTimeCustomizationFormPositionAndSize { get; set; }
+    }
 
     /// <summary>An item of a layout: where it stands in its group, its caption and how that is shown.</summary>
     public class BaseLayoutItem : Component, ISupportInitialize
@@ -43,6 +62,7 @@ namespace DevExpress.XtraLayout
         public Size MaxSize { get; set; }
         public SizeConstraintsType SizeConstraintsType { get; set; }
         public bool AllowHotTrack { get; set; } = true;
+        public DevExpress.XtraLayout.Utils.Padding Padding { get; set; } = new DevExpress.XtraLayout.Utils.Padding(2);
         public object Tag { get; set; }
         public bool Enabled { get => enabled && (Parent == null || Parent.Enabled); set { enabled = value; Owner?.UpdateLayout(); } }
         public bool Visible { get => visible && (Parent == null || Parent.Visible); set { visible = value; Owner?.UpdateLayout(); } }
@@ -85,8 +105,8 @@ namespace DevExpress.XtraLayout
         public DefaultBoolean EnableIndentsWithoutBorders { get; set; }
         internal override LayoutControl Owner => Root ?? Parent?.Owner;
         /// <summary>The indents around the group's items: left, top, right, bottom.</summary>
-        internal Padding Indents => GroupBordersVisible ? new Padding(12, 30, 12, 12)
-            : EnableIndentsWithoutBorders == DefaultBoolean.True ? new Padding(10) : Padding.Empty;
+        internal System.Windows.Forms.Padding Indents => GroupBordersVisible ? new System.Windows.Forms.Padding(12, 30, 12, 12)
+            : EnableIndentsWithoutBorders == DefaultBoolean.True ? new System.Windows.Forms.Padding(10) : System.Windows.Forms.Padding.Empty;
     }
 
     /// <summary>A control that lays out the controls it holds through the items of its Root group.</summary>
@@ -97,6 +117,7 @@ namespace DevExpress.XtraLayout
         readonly List<Label> captions = new List<Label>();
         readonly List<Tuple<Rectangle, string>> frames = new List<Tuple<Rectangle, string>>();
         public LayoutControl() { SetStyle(ControlStyles.ResizeRedraw | ControlStyles.OptimizedDoubleBuffer, true); }
+        public OptionsCustomizationForm OptionsCustomizationForm { get; } = new OptionsCustomizationForm();
         void ISupportInitialize.BeginInit() => initCount++;
         void ISupportInitialize.EndInit() { if (initCount > 0) initCount--; UpdateLayout(); }
         public LayoutControlGroup Root
@@ -123,7 +144,8 @@ namespace DevExpress.XtraLayout
             {
                 if (item is LayoutControlGroup g) { Place(g, inner); continue; }
                 var r = new Rectangle(new Point(inner.X + item.Location.X, inner.Y + item.Location.Y), item.Size);
-                r.Inflate(-2, -2);
+                var pad = item.Padding;
+                r = new Rectangle(r.X + pad.Left, r.Y + pad.Top, Math.Max(0, r.Width - pad.Left - pad.Right), Math.Max(0, r.Height - pad.Top - pad.Bottom));
                 if (item.TextVisible && item.Text.Length > 0)
                 {
                     var t = item.TextSize.IsEmpty ? TextRenderer.MeasureText(item.Text, Font) : item.TextSize;

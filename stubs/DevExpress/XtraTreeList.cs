@@ -20,17 +20,27 @@ namespace DevExpress.XtraTreeList
         public bool EnableColumnMenu { get; set; } = true;
         public bool EnableFooterMenu { get; set; } = true;
     }
+    public class TreeListOptionsCustomization
+    {
+        public bool AllowBandMoving { get; set; } = true;
+        public bool AllowBandResizing { get; set; } = true;
+        public bool AllowColumnMoving { get; set; } = true;
+        public bool AllowColumnResizing { get; set; } = true;
+    }
     public class TreeListOptionsBehavior
     {
         public bool Editable { get; set; } = true;
         public bool ReadOnly { get; set; }
         public bool AllowExpandOnDblClick { get; set; } = true;
+        public bool KeepSelectedOnClick { get; set; } = true;
     }
     public class TreeListOptionsSelection
     {
         public bool MultiSelect { get; set; }
         public bool EnableAppearanceFocusedCell { get; set; } = true;
+        public bool SelectNodesOnRightClick { get; set; }
     }
+    public enum DrawFocusRectStyle { None = 0, CellFocus, RowFocus, RowFullFocus }
     public class TreeListOptionsView
     {
         public bool ShowColumns { get; set; } = true;
@@ -39,6 +49,8 @@ namespace DevExpress.XtraTreeList
         public bool ShowVertLines { get; set; } = true;
         public bool ShowCheckBoxes { get; set; }
         public bool ShowRoot { get; set; } = true;
+        public bool EnableAppearanceOddRow { get; set; }
+        public DrawFocusRectStyle FocusRectStyle { get; set; }
     }
 
     public class FocusedNodeChangedEventArgs : EventArgs
@@ -192,6 +204,7 @@ namespace DevExpress.XtraTreeList
         public TreeListColumnCollection Columns { get; }
         public TreeListMultiSelection Selection { get; }
         public TreeListOptionsMenu OptionsMenu { get; } = new TreeListOptionsMenu();
+        public TreeListOptionsCustomization OptionsCustomization { get; } = new TreeListOptionsCustomization();
         public TreeListOptionsBehavior OptionsBehavior { get; } = new TreeListOptionsBehavior();
         public TreeListOptionsSelection OptionsSelection { get; } = new TreeListOptionsSelection();
         public TreeListOptionsView OptionsView { get; } = new TreeListOptionsView();
@@ -264,6 +277,7 @@ namespace DevExpress.XtraTreeList.Columns
         string caption = "";
         internal TreeList Owner;
         public string FieldName { get; set; } = "";
+        public int MinWidth { get; set; } = 20;
         public string Name { get; set; } = "";
         public string Caption { get => caption; set => caption = value ?? ""; }
         public bool Visible { get; set; } = true;
@@ -314,7 +328,9 @@ namespace DevExpress.XtraTreeList.Nodes
         public TreeListNode ParentNode => owner?.ParentNode;
         public TreeListNode RootNode { get { var n = this; while (n.ParentNode != null) n = n.ParentNode; return n; } }
         public object Tag { get; set; }
-        public bool HasChildren => Nodes.Count > 0;
+        bool hasChildren;
+        /// <summary>True when the node has child nodes or is marked as having some still to load.</summary>
+        public bool HasChildren { get => hasChildren || Nodes.Count > 0; set => hasChildren = value; }
         public int Level => ParentNode == null ? 0 : ParentNode.Level + 1;
         public int Index => owner?.IndexOf(this) ?? -1;
         public bool Visible { get; set; } = true;

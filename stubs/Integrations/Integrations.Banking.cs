@@ -12,6 +12,12 @@ namespace Integrations.Banking
     public class BankIntegrationPartner
     {
         public int IntegrationPartnerID { get; set; }
+        public string CompanyName { get; set; }
+        public string Token { get; set; }
+        /// <summary>The management company the bank serves (its MgmtCoID).</summary>
+        public int CustomerId { get; set; }
+        /// <summary>The AdvancedIntegrationBanks value of the bank's integration.</summary>
+        public int BankIntegrator { get; set; }
         public string BaseUrl { get; set; }
         public string ClientId { get; set; }
         public string ClientSecret { get; set; }

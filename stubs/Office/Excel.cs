@@ -1,12 +1,16 @@
 // Stand-in for Microsoft.Office.Interop.Excel (the Excel automation objects); no Excel is to be had here.
 // Only the members the project's files call. A workbook opened from an HTML or XML file keeps its
-// text; SaveAs writes that text to the new path.
+// text; SaveAs writes that text to the new path. A workbook made with Workbooks.Add keeps its sheets'
+// cells, and SaveAs writes them as an Excel XML (SpreadsheetML) workbook.
 using System;
 using System.Collections.Generic;
 using System.IO;
 
 namespace Microsoft.Office.Interop.Excel
 {
+    public enum XlWindowState { xlMaximized = -4137, xlMinimized = -4140, xlNormal = -4143 }
+    public enum XlHAlign { xlHAlignGeneral = 1, xlHAlignCenter = -4108, xlHAlignLeft = -4131, xlHAlignRight = -4152 }
+
     public enum XlFileFormat
     {
         xlExcel9795 = 43,
@@ -21,6 +25,8 @@ namespace Microsoft.Office.Interop.Excel
         public bool DisplayAlerts { get; set; } = true;
         public string Version { get; } = "16.0";
         public Workbooks Workbooks { get; }
+        public XlWindowState WindowState { get; set; } = XlWindowState.xlNormal;
+        public bool Visible { get; set; }
         public void Quit() { Workbooks.Close(); }
     }
 
@@ -35,14 +41,36 @@ namespace Microsoft.Office.Interop.Excel
             return wb;
         }
 
+        /// <summary>A new workbook with one empty sheet.</summary>
+        public Workbook Add(object Template = null)
+        {
+            var wb = new Workbook();
+            open.Add(wb);
+            return wb;
+        }
+
         public void Close() { open.Clear(); }
     }
 
     public class Workbook
     {
-        internal Workbook(string text) { Worksheets = new Sheets(new Worksheet(text)); }
+        private readonly string text;
+        internal Workbook(string text) { this.text = text; Worksheets = new Sheets(new Worksheet(text)); }
+        internal Workbook() { Worksheets = new Sheets(new Worksheet(null) { Name = "Sheet1" }); }
         public Sheets Worksheets { get; }
-        public void Close(object SaveChanges, object Filename, object RouteWorkbook) { }
+        public void Close(object SaveChanges = null, object Filename = null, object RouteWorkbook = null) { }
+
+        /// <summary>An opened workbook writes its text back; a new one writes its sheets' cells as an Excel XML workbook.</summary>
+        public void SaveAs(string Filename, object FileFormat = null)
+        {
+            if (text != null) { File.WriteAllText(Filename, text); return; }
+            var sb = new System.Text.StringBuilder();
+            sb.Append("<?xml version=\"1.0\"?>\n<?mso-application progid=\"Excel.Sheet\"?>\n");
+            sb.Append("<Workbook xmlns=\"urn:schemas-microsoft-com:office:spreadsheet\" xmlns:ss=\"urn:schemas-microsoft-com:office:spreadsheet\">\n");
+            foreach (var ws in Worksheets.All) ws.WriteXml(sb);
+            sb.Append("</Workbook>\n");
+            File.WriteAllText(Filename, sb.ToString());
+        }
     }
 
     public class Sheets
@@ -51,16 +79,66 @@ namespace Microsoft.Office.Interop.Excel
         internal Sheets(params Worksheet[] items) { sheets.AddRange(items); }
         /// <summary>One-based, as in Excel.</summary>
         public Worksheet this[object index] => sheets[Convert.ToInt32(index) - 1];
+        internal IEnumerable<Worksheet> All => sheets;
+        public int Count => sheets.Count;
+        /// <summary>A new empty sheet, put before the first one as Excel puts it before the active sheet.</summary>
+        public object Add(object Before = null, object After = null, object Count = null, object Type = null)
+        {
+            var ws = new Worksheet(null) { Name = "Sheet" + (sheets.Count + 1) };
+            sheets.Insert(0, ws);
+            return ws;
+        }
     }
 
     public class Worksheet
     {
         private readonly string text;
+        private readonly SortedDictionary<int, SortedDictionary<int, Range>> cells = new SortedDictionary<int, SortedDictionary<int, Range>>();
+        private readonly SortedDictionary<int, Range> columns = new SortedDictionary<int, Range>();
         internal Worksheet(string text) { this.text = text; UsedRange = new Range(); }
         public Range UsedRange { get; }
+        public string Name { get; set; } = "";
 
-        public void SaveAs(string Filename, object FileFormat, object Password, object WriteResPassword, object ReadOnlyRecommended,
-            object CreateBackup, object AddToMru, object TextCodepage, object TextVisualLayout, object Local)
+        /// <summary>The cell at a one-based row and column.</summary>
+        public Range Cells(object RowIndex, object ColumnIndex)
+        {
+            int r = Convert.ToInt32(RowIndex), c = Convert.ToInt32(ColumnIndex);
+            if (!cells.TryGetValue(r, out var row)) cells[r] = row = new SortedDictionary<int, Range>();
+            if (!row.TryGetValue(c, out var cell)) row[c] = cell = new Range();
+            return cell;
+        }
+
+        /// <summary>The one-based column, for its width and alignment.</summary>
+        public Range Columns(object ColumnIndex)
+        {
+            int c = Convert.ToInt32(ColumnIndex);
+            if (!columns.TryGetValue(c, out var col)) columns[c] = col = new Range();
+            return col;
+        }
+
+        internal void WriteXml(System.Text.StringBuilder sb)
+        {
+            string esc(string s) => System.Security.SecurityElement.Escape(s ?? "");
+            sb.Append("<Worksheet ss:Name=\"").Append(esc(Name)).Append("\"><Table>\n");
+            foreach (var col in columns)
+                sb.Append("<Column ss:Index=\"").Append(col.Key).Append("\" ss:Width=\"").Append(Convert.ToDouble(col.Value.ColumnWidth ?? 8.43) * 7).Append("\"/>\n");
+            foreach (var row in cells)
+            {
+                sb.Append("<Row ss:Index=\"").Append(row.Key).Append("\">");
+                foreach (var cell in row.Value)
+                {
+                    // A leading apostrophe marks literal text, as in Excel; it is not part of the value.
+                    var v = Convert.ToString(cell.Value.FormulaR1C1 ?? cell.Value.Value) ?? "";
+                    if (v.StartsWith("'")) v = v.Substring(1);
+                    sb.Append("<Cell ss:Index=\"").Append(cell.Key).Append("\"><Data ss:Type=\"String\">").Append(esc(v)).Append("</Data></Cell>");
+                }
+                sb.Append("</Row>\n");
+            }
+            sb.Append("</Table></Worksheet>\n");
+        }
+
+        public void SaveAs(string Filename, object FileFormat = null, object Password = null, object WriteResPassword = null, object ReadOnlyRecommended = null,
+            object CreateBackup = null, object AddToMru = null, object TextCodepage = null, object TextVisualLayout = null, object Local = null)
         {
             File.WriteAllText(Filename, text);
         }
@@ -68,6 +146,10 @@ namespace Microsoft.Office.Interop.Excel
 
     public class Range
     {
+        public object FormulaR1C1 { get; set; }
+        public object Value { get; set; }
+        public object ColumnWidth { get; set; }
+        public object HorizontalAlignment { get; set; }
         public Range EntireColumn => this;
         /// <summary>Column widths are not kept by this stand-in, so there is nothing to fit.</summary>
         public object AutoFit() => true;

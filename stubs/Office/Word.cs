@@ -51,6 +51,8 @@ namespace Microsoft.Office.Interop.Word
         private byte[] content;
         internal Document(Documents owner, byte[] content) { this.owner = owner; this.content = content; }
         public string FullName { get; private set; } = "";
+        /// <summary>The document's bookmarks; this stand-in reads no document structure, so a document made from a file has none.</summary>
+        public Bookmarks Bookmarks { get; } = new Bookmarks();
         public void SaveAs2(object FileName, object FileFormat = null)
         {
             File.WriteAllBytes((string)FileName, content);
@@ -65,5 +67,26 @@ namespace Microsoft.Office.Interop.Word
             throw new NotSupportedException("Exporting a document as " + ExportFormat + " needs Microsoft Word.");
         }
         public void Close(object SaveChanges = null) { owner.Remove(this); }
+    }
+
+    public class Bookmarks : IEnumerable<Bookmark>
+    {
+        private readonly List<Bookmark> list = new List<Bookmark>();
+        public int Count => list.Count;
+        /// <summary>One-based, as in Word.</summary>
+        public Bookmark this[object index] => list[Convert.ToInt32(index) - 1];
+        public Bookmark Add(string Name, object Range = null) { var b = new Bookmark(this, Name); list.Add(b); return b; }
+        internal void Remove(Bookmark b) => list.Remove(b);
+        public IEnumerator<Bookmark> GetEnumerator() => list.GetEnumerator();
+        System.Collections.IEnumerator System.Collections.IEnumerable.GetEnumerator() => list.GetEnumerator();
+    }
+
+    public class Bookmark
+    {
+        private readonly Bookmarks owner;
+        internal Bookmark(Bookmarks owner, string name) { this.owner = owner; Name = name; }
+        public string Name { get; }
+        /// <summary>Removes the mark; the text it marked stays.</summary>
+        public void Delete() => owner.Remove(this);
     }
 }

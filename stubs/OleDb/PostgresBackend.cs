@@ -93,12 +93,13 @@ namespace System.Data.OleDb
             var inputs = all.Where(p => p.Direction == ParameterDirection.Input || p.Direction == ParameterDirection.InputOutput).ToList();
             if (c.CommandType == CommandType.StoredProcedure)
             {
-                cmd.CommandText = TSqlToPostgres.ProcedureCall(c.CommandText.Trim(), inputs.Select((p, i) => "@p" + i).ToArray());
-                for (int i = 0; i < inputs.Count; i++) cmd.Parameters.Add(ToNpgsql("p" + i, inputs[i]));
+                cmd.CommandText = TSqlToPostgres.ProcedureCall(c.CommandText.Trim(), inputs.Select((p, i) => "@p" + i).ToArray(), ProcedureExists);
+                if (cmd.CommandText != TSqlToPostgres.EmptyResult)
+                    for (int i = 0; i < inputs.Count; i++) cmd.Parameters.Add(ToNpgsql("p" + i, inputs[i]));
                 return cmd;
             }
             int marks = 0;
-            cmd.CommandText = ReplaceMarks(TSqlToPostgres.Rewrite(c.CommandText), ref marks);
+            cmd.CommandText = ReplaceMarks(TSqlToPostgres.Rewrite(c.CommandText, ProcedureExists), ref marks);
             if (marks > 0)
             {
                 if (marks > inputs.Count) throw new OleDbException("No value given for one or more required parameters.");
@@ -107,6 +108,26 @@ namespace System.Data.OleDb
             else
                 foreach (var p in inputs) cmd.Parameters.Add(ToNpgsql(p.ParameterName.TrimStart('@', ':', '?'), p));
             return cmd;
+        }
+
+        private static readonly System.Collections.Concurrent.ConcurrentDictionary<string, bool> KnownProcedures = new System.Collections.Concurrent.ConcurrentDictionary<string, bool>();
+
+        /// <summary>Whether the database holds a function of that name (the data host's stored
+        /// procedures are PostgreSQL functions). Only found names are remembered.</summary>
+        private bool ProcedureExists(string name)
+        {
+            var key = _cn.ConnectionString + "|" + name;
+            if (KnownProcedures.ContainsKey(key)) return true;
+            var dot = name.LastIndexOf('.');
+            using (var cmd = new NpgsqlCommand("SELECT EXISTS (SELECT 1 FROM pg_proc p JOIN pg_namespace n ON n.oid = p.pronamespace " +
+                                               "WHERE p.proname = @n AND (@s = '' AND n.nspname = ANY (current_schemas(false)) OR n.nspname = @s))", _cn))
+            {
+                cmd.Parameters.AddWithValue("n", name.Substring(dot + 1));
+                cmd.Parameters.AddWithValue("s", dot < 0 ? "" : name.Substring(0, dot));
+                if (!(bool)cmd.ExecuteScalar()) return false;
+            }
+            KnownProcedures[key] = true;
+            return true;
         }
 
         private static void AssignOutputs(DbDataReader r, List<OleDbParameter> outputs)

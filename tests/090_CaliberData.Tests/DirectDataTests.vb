@@ -3,18 +3,18 @@ Imports AlmeVo
 Imports AlmeVo.Enums
 Imports Xunit
 
-' The local database the direct connection reaches (stubs/OleDb): started by
-' stubs/OleDb/start-db.sh unless CALIBER_PGSQL already names one.
+' The local database the direct connection reaches (stubs/OleDb): started, with the data host's
+' tables and the sample data, by db/setup.sh unless CALIBER_PGSQL already names one.
 Public Class LocalDatabase
     Public ReadOnly Data As CaliberData.Data
 
     Public Sub New()
         If String.IsNullOrEmpty(Environment.GetEnvironmentVariable("CALIBER_PGSQL")) Then
             Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
-            Do Until IO.File.Exists(IO.Path.Combine(dir, "stubs/OleDb/start-db.sh"))
+            Do Until IO.File.Exists(IO.Path.Combine(dir, "db/setup.sh"))
                 dir = IO.Path.GetDirectoryName(dir.TrimEnd("/"c))
             Loop
-            Dim p As Process = Process.Start(New ProcessStartInfo("bash", IO.Path.Combine(dir, "stubs/OleDb/start-db.sh")) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim p As Process = Process.Start(New ProcessStartInfo("bash", IO.Path.Combine(dir, "db/setup.sh") & " sample") With {.UseShellExecute = False, .RedirectStandardOutput = True})
             Dim line As String = p.StandardOutput.ReadToEnd().Trim()
             p.WaitForExit()
             Environment.SetEnvironmentVariable("CALIBER_PGSQL", line.Substring(line.IndexOf("'"c) + 1).TrimEnd("'"c))

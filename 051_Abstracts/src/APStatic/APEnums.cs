@@ -3,6 +3,27 @@ using System;
 namespace APStatic.Enums
 {
     /// <summary>
+    /// How far an invoice is to be validated. The checks are cumulative (APInvoiceEntry.InvoiceValidationErrors):
+    /// each state takes the checks of every state below it.
+    /// </summary>
+    public enum InvoiceValidationState
+    {
+        Save = 0,
+        SaveOnCharge,
+        Approve,
+        Ready_To_Pay,
+        Posting_Expenses,
+        Paying,
+
+        // other names of the states above
+        Active = Save,
+        BasicValidation = Save,
+        OkToProcess = Paying,
+        PostToPrintQ = Paying,
+        Full = Paying
+    }
+
+    /// <summary>
     /// Enumerations of the AP module: workflow stage and action types, invoice statuses, GL sources.
     /// Workflow actions are stored as a byte (ActionType column), so every action value stays below 256.
     /// </summary>

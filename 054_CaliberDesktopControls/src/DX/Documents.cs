@@ -251,7 +251,7 @@ namespace Caliber.Desktop.Controls.DX
             if (!Enum.TryParse(_objectType.ToString(), out ot))
                 throw new InvalidCastException($"Unable to cast {_objectType} from int to Enums.ObjectTypes.");
 
-            if (document.ItemType == AlmeVo.Enums.ObjectTypes.NotSet)
+            if (document.ItemType == default(AlmeVo.Enums.ObjectTypes))
             {
                 document.ItemID = _refId;
                 document.ItemType = ot;
@@ -539,7 +539,7 @@ namespace Caliber.Desktop.Controls.DX
                 name = _documents[docIndex].DocTitle;
 
             _documents[docIndex].DocTitle = name;
-            _documents[docIndex].State = AlmeVo.Enums.ObjectStates.Changed;
+            _documents[docIndex].State = AlmeVo.Enums.ObjectStates.Modified;
 
             gvDocuments.RefreshData();
             CallEditMade();

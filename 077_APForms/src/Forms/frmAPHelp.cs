@@ -7,8 +7,6 @@ using SharedObjects;
 using CommonClasses;
 using System.Windows.Forms;
 using DevExpress.XtraBars.Navigation;
-using APApplicationLayer.Classes;
-using APApplicationLayer.Models;
 
 namespace APForms.Forms
 {

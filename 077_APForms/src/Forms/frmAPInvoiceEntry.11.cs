@@ -14,7 +14,7 @@ using DevExpress.XtraBars;
 using DevExpress.XtraEditors;
 using Caliber.Exceptions;
 using ErrorReporting;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using EventFactory;
 using LoggingService;
 

@@ -10,14 +10,12 @@ using APFunctions;
 using Abstracts.General;
 using DevExpress.XtraEditors;
 using KeyPressEventArgs = System.Windows.Forms.KeyPressEventArgs;
-using Abstracts.Classes;
 using DevExpress.XtraGrid.Views.Grid;
 using DevExpress.XtraGrid;
 using DevExpress.Utils.Extensions;
 using Abstracts;
 using APStatic;
 using APEmptyClasses;
-using APFunctions.Classes;
 
 namespace APForms.Forms
 {

@@ -2,15 +2,13 @@ using APApplicationLayer;
 using APForms.UserControls;
 using APStatic;
 using DevExpress.XtraEditors;
-using AlmeVo.Enums ;
+using static AlmeVo.Enums ;
 using System;
 using System.ComponentModel;
 using System.Diagnostics;
 using System.Drawing.Drawing2D;
 using System.Reflection;
 using System.Windows.Forms;
-using APForms.SettingsFiles;
-using APForms.Classes;
 using DevExpress.XtraLayout;
 
 namespace APForms.Forms

@@ -1,4 +1,3 @@
-using APForms.SettingsFiles;
 using APForms.UserControls;
 using Caliber.Desktop.Controls.Classes;
 using System;

@@ -9,7 +9,6 @@ using APApplicationLayer;
 using APBusiness;
 using APBusiness.Functions;
 using APEmptyClasses.Functions;
-using APForms.SettingsFiles;
 using APForms.UserControls;
 using APFunctions;
 using APStatic.Enums;

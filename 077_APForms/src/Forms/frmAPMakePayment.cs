@@ -3,9 +3,7 @@ using AlmeVo;
 using System;
 using Abstracts;
 using Abstracts.AP.Payments;
-using APBusiness.AP.Payments;
 using ErrorReporting;
-using ControlsLib.Resources;
 using Abstracts.AP;
 
 namespace APForms.Forms

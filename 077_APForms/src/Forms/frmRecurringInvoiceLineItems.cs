@@ -2,7 +2,6 @@ using Abstracts.AP;
 using System;
 using System.Collections.Generic;
 using System.Windows.Forms;
-using APBusiness.AP;
 using System.Drawing;
 using ControlsLib;
 using SharedObjects;

@@ -1,12 +1,8 @@
 using Abstracts.AP;
-using APApplicationLayer.AP;
 using APEmptyClasses.Functions;
-using APEmptyClasses.Models;
 using APForms.Forms;
 using APStatic.Enums;
-using APUtilities.Functions.WorkFlow;
 using APUtilities.Models;
-using APUtilities.Models.AbstractClasses;
 using DevExpress.XtraEditors;
 using DevExpress.XtraGrid;
 using DevExpress.XtraGrid.Columns;
@@ -20,9 +16,7 @@ using System.Drawing;
 using System.Runtime.Remoting.Activation;
 using System.Security.Policy;
 using System.Windows.Forms;
-using APApplicationLayer.Main;
 using APApplicationLayer;
-using APUtilities.Functions;
 
 namespace APForms.UserControls
 {

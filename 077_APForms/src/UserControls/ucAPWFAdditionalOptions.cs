@@ -7,7 +7,7 @@ using DevExpress.XtraGrid.Views.Base;
 using DevExpress.XtraGrid.Views.Layout;
 using DevExpress.XtraEditors;
 using ErrorReporting;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using System;
 using System.Windows.Forms;
 using APApplicationLayer;

@@ -2,11 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using System.Windows.Forms;
-using APApplicationLayer.AP.Clients;
-using APApplicationLayer.AP.Invoices;
 using APUtilities.Models;
-using static APUtilities.Functions.DataValidation;
-using Session = CommonClasses.AppSession;
 
 namespace APForms.UserControls;
 

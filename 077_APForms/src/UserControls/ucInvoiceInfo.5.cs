@@ -4,11 +4,7 @@ using DevExpress.XtraEditors;
 using DevExpress.XtraGrid.Views.Grid;
 using APUtilities.Interfaces;
 using AlmeVo;
-using AlmeVo.ReturnTypes;
-using APApplicationLayer.Validation;
-using BusinessObjects;
 using Caliber.Exceptions;
-using Iso = AlmeVo.Iso;
 
 namespace APForms.UserControls
 {

@@ -5,7 +5,7 @@ using System.Windows.Forms;
 using System.Text;
 using DevExpress.XtraEditors;
 using DevExpress.XtraEditors.Repository;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using Abstracts.AP;
 using Abstracts.AR;
 using Abstracts.General;

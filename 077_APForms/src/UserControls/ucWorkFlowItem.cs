@@ -2,7 +2,6 @@ using Abstracts.AP;
 using Abstracts.General;
 using APBusiness;
 using APBusiness.Models.InvoiceActions;
-using APForms.EventArguments;
 using APForms.Forms;
 using APStatic.Enums;
 using DevExpress.XtraEditors;

@@ -10,7 +10,9 @@ namespace StaticObjects.Classes
         {
             UserSettingsBlank,
             AlertOffCount,
-            ARBasisMismatchOnApplication
+            ARBasisMismatchOnApplication,
+            /// <summary>A diagnostic line (Common_Objects writes the resolved settings path).</summary>
+            Debug
         }
     }
 }
