@@ -5,6 +5,7 @@
 # also the sample data (db/sample-data.sql, which first empties the tables it fills). Prints the
 # setting line:   eval "$(bash db/setup.sh sample)"
 set -euo pipefail
+export PGOPTIONS="-c client_min_messages=warning"
 here="$(cd "$(dirname "$0")" && pwd)"
 line="$(bash "$here/../stubs/OleDb/start-db.sh")"
 psql_args=(-h 127.0.0.1 -p "${CALIBER_PGPORT:-55432}" -U postgres -d "${CALIBER_PGDB:-caliber}" -q -v ON_ERROR_STOP=1)

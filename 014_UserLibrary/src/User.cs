@@ -14,7 +14,7 @@ namespace UserLibrary
             object UseDefaultEmailClient = false;
             // The && short-circuits, so the cast to bool runs only after the lookup reports
             // success.
-            return (d.SelectScalarObject("SELECT UseDefaultEmailClient FROM Employees WHERE EmployeeID = " + EmployeeID, ref UseDefaultEmailClient, "d", ref eMsg)) && (bool)UseDefaultEmailClient;
+            return (d.SelectScalarObject("SELECT UseDefaultEmailClient FROM Employees WHERE EmployeeID = " + EmployeeID, ref UseDefaultEmailClient, "b", ref eMsg)) && (bool)UseDefaultEmailClient;
         }
     }
 }

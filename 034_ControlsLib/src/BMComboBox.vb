@@ -27,9 +27,14 @@ Public Class BMComboBox
         Properties.Items.Add(item)
     End Sub
 
-    ''' <summary>The list's items, in order.</summary>
-    Public Function GetItems() As List(Of Object)
-        Return Properties.Items.Cast(Of Object)().ToList()
+    ''' <summary>Empties the list.</summary>
+    Public Sub ClearItems()
+        Properties.Items.Clear()
+    End Sub
+
+    ''' <summary>The list's items, in order: the live list, so an item added to it shows in the combo.</summary>
+    Public Function GetItems() As DevExpress.XtraEditors.Repository.ComboBoxItemCollection
+        Return Properties.Items
     End Function
 
     Public Property AutoCompleteCustomSource As AutoCompleteStringCollection

@@ -117,7 +117,7 @@ Public Class QRGenerator
   Public Shared Function GetCampaignByCouponFormat(ByVal couponFormat As CouponTypes) As QrCampaigns
 
     Select Case couponFormat
-      ' These coupon types use the SDNP campaign. Every other type falls back to QrCoupons.
+      ' These coupon types use the SDNP campaign. Every other type falls back to Coupon.
       Case CouponTypes.Earn, CouponTypes.Redeem, CouponTypes.RedeemSnap, CouponTypes.DoItYourself, CouponTypes.Rebate, CouponTypes.RedeemRad, CouponTypes.OverrideGMessage, CouponTypes.SocialLike
         Return QrCampaigns.SDNP
       Case Else

@@ -414,6 +414,22 @@ Public Class Task
             Return mEndDate > New Date(2000, 1, 1) And mEndDate < New Date(2000, 1, 2)
         End Get
     End Property
+    ''' <summary>
+    ''' The slot a task is planned in: an all-day task's day; a timed task's time of day on the
+    ''' fixed date 1 January 2000 that the viewer's time slots (TimePos.PosTime) carry.
+    ''' </summary>
+    Public ReadOnly Property PlannedTime As Date
+        Get
+            If mIsAllDay Then Return JustStartDate
+            Return New Date(2000, 1, 1, mStartDate.Hour, mStartDate.Minute, 0)
+        End Get
+    End Property
+    ''' <summary>The day the task is scheduled on, without its time.</summary>
+    Public ReadOnly Property ScheduledDate As Date
+        Get
+            Return JustStartDate
+        End Get
+    End Property
 
 #End Region
 #Region "Constructors"

@@ -133,7 +133,7 @@ Public Class TaskStatus
         arParms.Add(BuildParam.BuildParam(OleDbType.Boolean, mIsSystem, "@IsSystem", ParameterDirection.Input))
         ' The saving user is read from Globals.gUsr at save time, not stored on this object. Any
         ' exception here is caught in Save and returned through erMsg.
-        arParms.Add(BuildParam.BuildParam(OleDbType.Integer, Globals.gUsr.RefID, "@UserID", ParameterDirection.Input))
+        arParms.Add(BuildParam.BuildParam(OleDbType.Integer, SharedObjects.Globals.gUsr.RefID, "@UserID", ParameterDirection.Input))
         arParms.Add(BuildParam.BuildParam(OleDbType.Integer, 0, "@NewID", ParameterDirection.Output))
 
         Return arParms.ToArray(GetType(OleDbParameter))

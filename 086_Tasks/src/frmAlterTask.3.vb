@@ -344,7 +344,7 @@ Partial Public Class frmAlterTask
         'Required for Windows Form Designer support
         '
         InitializeComponent()
-        Me.Icon = Globals.Favicon
+        Me.Icon = SharedObjects.Globals.Favicon
         '
         'Add any constructor code after InitializeComponent call
         '
@@ -358,7 +358,7 @@ Partial Public Class frmAlterTask
         'Required for Windows Form Designer support
         '
         InitializeComponent()
-        Me.Icon = Globals.Favicon
+        Me.Icon = SharedObjects.Globals.Favicon
         '
         'Add any constructor code after InitializeComponent call
         '
@@ -378,7 +378,7 @@ Partial Public Class frmAlterTask
         'Required for Windows Form Designer support
         '
         InitializeComponent()
-        Me.Icon = Globals.Favicon
+        Me.Icon = SharedObjects.Globals.Favicon
         '
         'Add any constructor code after InitializeComponent call
         '

@@ -12,7 +12,6 @@ Partial Public Class frmTaskViewer
     Inherits DevExpress.XtraEditors.XtraUserControl
 
 #Region " Variables "
-    Private Property dtpViewDate As ControlsLib.BMDatePicker
     Private mUserID As Integer = 0
     Private mUserIsAdmin As Boolean = False
     Private mStartDate As Date = dNull(Nothing, 0, True, Nothing)
@@ -167,7 +166,7 @@ Partial Public Class frmTaskViewer
                 If Not tSearchList Is Nothing Then
                     For Each t As Task In tSearchList
                         If t.UntilCompleted = False Then
-                            If t.Frequency = CType(Task.FrequencyEnum.Daily, Task.FrequencyEnum) Then
+                            If t.Frequency = Enums.Frequency.Daily Then
                                 If IsTodayTheDay(t, sDate) = True Then
                                     Dim bGenerate As Boolean = False
                                     ' An EndDate at or before the null date counts as no end date.

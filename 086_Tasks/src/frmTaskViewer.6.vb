@@ -15,8 +15,8 @@ Partial Public Class frmTaskViewer
 
     Private Sub pnlAllDay_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlAllDay.MouseMove
         MethodTimeLogger.Enter(MethodInfo.GetCurrentMethod(),
-                               LogFolder:="Toolboxes.Daily Tasks",
-                               Parameters:=New Object() {sender, e})
+                               functionalArea:="Toolboxes.Daily Tasks",
+                               parameterValues:=New Object() {sender, e})
         Dim sw As Stopwatch = Stopwatch.StartNew
 
         Try
@@ -57,7 +57,7 @@ Partial Public Class frmTaskViewer
             Throw
         Finally
             sw.Stop()
-            MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), sw.ElapsedMilliseconds, LogFolder:="Toolboxes.Daily Tasks")
+            MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), sw.ElapsedMilliseconds, functionalArea:="Toolboxes.Daily Tasks")
         End Try
 
 
@@ -65,8 +65,8 @@ Partial Public Class frmTaskViewer
 
     Private Sub pnlAllDay_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pnlAllDay.Paint
         MethodTimeLogger.Enter(MethodInfo.GetCurrentMethod(),
-                                LogFolder:="Toolboxes.Daily Tasks",
-                                Parameters:=New Object() {sender, e})
+                                functionalArea:="Toolboxes.Daily Tasks",
+                                parameterValues:=New Object() {sender, e})
         Dim sw As Stopwatch = Stopwatch.StartNew
 
         Try
@@ -87,15 +87,15 @@ Partial Public Class frmTaskViewer
             Throw
         Finally
             sw.Stop()
-            MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), sw.ElapsedMilliseconds, LogFolder:="Toolboxes.Daily Tasks")
+            MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), sw.ElapsedMilliseconds, functionalArea:="Toolboxes.Daily Tasks")
         End Try
 
     End Sub
 
     Private Sub frmTaskViewer_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
         MethodTimeLogger.Enter(MethodInfo.GetCurrentMethod(),
-                               LogFolder:="Toolboxes.Daily Tasks",
-                               Parameters:=New Object() {sender, e})
+                               functionalArea:="Toolboxes.Daily Tasks",
+                               parameterValues:=New Object() {sender, e})
         Dim sw As Stopwatch = Stopwatch.StartNew
 
         Try
@@ -116,14 +116,14 @@ Partial Public Class frmTaskViewer
             Throw
         Finally
             sw.Stop()
-            MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), sw.ElapsedMilliseconds, LogFolder:="Toolboxes.Daily Tasks")
+            MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), sw.ElapsedMilliseconds, functionalArea:="Toolboxes.Daily Tasks")
         End Try
     End Sub
 
     Private Sub frmTaskViewer_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         MethodTimeLogger.Enter(MethodInfo.GetCurrentMethod(),
-                               LogFolder:="Toolboxes.Daily Tasks",
-                               Parameters:=New Object() {sender, e})
+                               functionalArea:="Toolboxes.Daily Tasks",
+                               parameterValues:=New Object() {sender, e})
         Dim sw As Stopwatch = Stopwatch.StartNew
 
         Try
@@ -137,14 +137,14 @@ Partial Public Class frmTaskViewer
             Throw
         Finally
             sw.Stop()
-            MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), sw.ElapsedMilliseconds, LogFolder:="Toolboxes.Daily Tasks")
+            MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), sw.ElapsedMilliseconds, functionalArea:="Toolboxes.Daily Tasks")
         End Try
     End Sub
 
     Private Sub dtpViewDate_ValueChanged(sender As Object, e As EventArgs) Handles dtpViewDate.ValueChanged
         MethodTimeLogger.Enter(MethodInfo.GetCurrentMethod(),
-                               LogFolder:="Toolboxes.Daily Tasks",
-                               Parameters:=New Object() {sender, e})
+                               functionalArea:="Toolboxes.Daily Tasks",
+                               parameterValues:=New Object() {sender, e})
         Dim sw As Stopwatch = Stopwatch.StartNew
         Dim sError As String
         Try
@@ -161,14 +161,14 @@ Partial Public Class frmTaskViewer
             Throw
         Finally
             sw.Stop()
-            MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), sw.ElapsedMilliseconds, LogFolder:="Toolboxes.Daily Tasks")
+            MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), sw.ElapsedMilliseconds, functionalArea:="Toolboxes.Daily Tasks")
         End Try
     End Sub
 
     Private Sub sharedAddTask_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbAddTask.Click, cmTaskListAdd.Click
         MethodTimeLogger.Enter(MethodInfo.GetCurrentMethod(),
-                               LogFolder:="Toolboxes.Daily Tasks",
-                               Parameters:=New Object() {sender, e})
+                               functionalArea:="Toolboxes.Daily Tasks",
+                               parameterValues:=New Object() {sender, e})
         Dim sw As Stopwatch = Stopwatch.StartNew
         Dim sError As String
         Try
@@ -185,14 +185,14 @@ Partial Public Class frmTaskViewer
             Throw
         Finally
             sw.Stop()
-            MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), sw.ElapsedMilliseconds, LogFolder:="Toolboxes.Daily Tasks")
+            MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), sw.ElapsedMilliseconds, functionalArea:="Toolboxes.Daily Tasks")
         End Try
     End Sub
 
     Private Sub sharedEditTask_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbEditTask.Click, cmTaskListEdit.Click
         MethodTimeLogger.Enter(MethodInfo.GetCurrentMethod(),
-                               LogFolder:="Toolboxes.Daily Tasks",
-                               Parameters:=New Object() {sender, e})
+                               functionalArea:="Toolboxes.Daily Tasks",
+                               parameterValues:=New Object() {sender, e})
         Dim sw As Stopwatch = Stopwatch.StartNew
         Dim sError As String
         Try
@@ -207,14 +207,14 @@ Partial Public Class frmTaskViewer
             Throw
         Finally
             sw.Stop()
-            MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), sw.ElapsedMilliseconds, LogFolder:="Toolboxes.Daily Tasks")
+            MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), sw.ElapsedMilliseconds, functionalArea:="Toolboxes.Daily Tasks")
         End Try
     End Sub
 
     Private Sub sharedDeleteTask_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbDeleteTask.Click, cmTaskListDelete.Click
         MethodTimeLogger.Enter(MethodInfo.GetCurrentMethod(),
-                               LogFolder:="Toolboxes.Daily Tasks",
-                               Parameters:=New Object() {sender, e})
+                               functionalArea:="Toolboxes.Daily Tasks",
+                               parameterValues:=New Object() {sender, e})
         Dim sw As Stopwatch = Stopwatch.StartNew
         Dim sError As String
         Try
@@ -228,14 +228,14 @@ Partial Public Class frmTaskViewer
             Throw
         Finally
             sw.Stop()
-            MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), sw.ElapsedMilliseconds, LogFolder:="Toolboxes.Daily Tasks")
+            MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), sw.ElapsedMilliseconds, functionalArea:="Toolboxes.Daily Tasks")
         End Try
     End Sub
 
     Private Sub tsbRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbRefresh.Click
         MethodTimeLogger.Enter(MethodInfo.GetCurrentMethod(),
-                               LogFolder:="Toolboxes.Daily Tasks",
-                               Parameters:=New Object() {sender, e})
+                               functionalArea:="Toolboxes.Daily Tasks",
+                               parameterValues:=New Object() {sender, e})
         Dim sw As Stopwatch = Stopwatch.StartNew
         Dim sError As String
         Try
@@ -249,14 +249,14 @@ Partial Public Class frmTaskViewer
             Throw
         Finally
             sw.Stop()
-            MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), sw.ElapsedMilliseconds, LogFolder:="Toolboxes.Daily Tasks")
+            MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), sw.ElapsedMilliseconds, functionalArea:="Toolboxes.Daily Tasks")
         End Try
     End Sub
 
     Private Sub tsbEditTaskTypes_Click(sender As Object, e As EventArgs) Handles tsbEditTaskTypes.Click
         MethodTimeLogger.Enter(MethodInfo.GetCurrentMethod(),
-                               LogFolder:="Toolboxes.Daily Tasks",
-                               Parameters:=New Object() {sender, e})
+                               functionalArea:="Toolboxes.Daily Tasks",
+                               parameterValues:=New Object() {sender, e})
         Dim sw As Stopwatch = Stopwatch.StartNew
         Dim sError As String
         Try
@@ -274,14 +274,14 @@ Partial Public Class frmTaskViewer
             Throw
         Finally
             sw.Stop()
-            MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), sw.ElapsedMilliseconds, LogFolder:="Toolboxes.Daily Tasks")
+            MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), sw.ElapsedMilliseconds, functionalArea:="Toolboxes.Daily Tasks")
         End Try
     End Sub
 
     Private Sub frmTaskViewer_Resize(sender As Object, e As EventArgs) Handles Me.Resize
         MethodTimeLogger.Enter(MethodInfo.GetCurrentMethod(),
-                               LogFolder:="Toolboxes.Daily Tasks",
-                               Parameters:=New Object() {sender, e})
+                               functionalArea:="Toolboxes.Daily Tasks",
+                               parameterValues:=New Object() {sender, e})
         Dim sw As Stopwatch = Stopwatch.StartNew
         Dim bHideTasks As Boolean = False
         Try
@@ -317,7 +317,7 @@ Partial Public Class frmTaskViewer
             Throw
         Finally
             sw.Stop()
-            MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), sw.ElapsedMilliseconds, LogFolder:="Toolboxes.Daily Tasks")
+            MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), sw.ElapsedMilliseconds, functionalArea:="Toolboxes.Daily Tasks")
         End Try
     End Sub
 
@@ -328,8 +328,8 @@ Partial Public Class frmTaskViewer
     Private Sub pnlTasks_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlTasks.MouseDown
 
         MethodTimeLogger.Enter(MethodInfo.GetCurrentMethod(),
-                               LogFolder:="Toolboxes.Daily Tasks",
-                               Parameters:=New Object() {sender, e})
+                               functionalArea:="Toolboxes.Daily Tasks",
+                               parameterValues:=New Object() {sender, e})
 
         Dim sw As Stopwatch = Stopwatch.StartNew
 
@@ -388,7 +388,7 @@ Partial Public Class frmTaskViewer
                 Next
                 ' If no slot lies at or above the click, StartDate stays dNull and no draft is
                 ' added.
-                If MyT.StartDate <> dNull Then
+                If MyT.StartDate <> dNull(Nothing) Then
                     mTaskList.Add(MyT)
                 End If
             End If
@@ -403,15 +403,15 @@ Partial Public Class frmTaskViewer
             Throw
         Finally
             sw.Stop()
-            MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), sw.ElapsedMilliseconds, LogFolder:="Toolboxes.Daily Tasks")
+            MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), sw.ElapsedMilliseconds, functionalArea:="Toolboxes.Daily Tasks")
         End Try
     End Sub
 
     Private Sub pnlTasks_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlTasks.MouseMove
 
         MethodTimeLogger.Enter(MethodInfo.GetCurrentMethod(),
-                               LogFolder:="Toolboxes.Daily Tasks",
-                               Parameters:=New Object() {sender, e})
+                               functionalArea:="Toolboxes.Daily Tasks",
+                               parameterValues:=New Object() {sender, e})
 
         Dim sw As Stopwatch = Stopwatch.StartNew
 
@@ -449,7 +449,7 @@ Partial Public Class frmTaskViewer
             Throw
         Finally
             sw.Stop()
-            MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), sw.ElapsedMilliseconds, LogFolder:="Toolboxes.Daily Tasks")
+            MethodTimeLogger.Log(MethodInfo.GetCurrentMethod(), sw.ElapsedMilliseconds, functionalArea:="Toolboxes.Daily Tasks")
         End Try
     End Sub
 

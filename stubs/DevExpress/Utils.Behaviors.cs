@@ -11,5 +11,13 @@ namespace DevExpress.Utils.Behaviors
         public BehaviorManager(IContainer container) { container?.Add(this); }
         public void BeginInit() { }
         public void EndInit() { }
+        /// <summary>Attaches the behaviors to a control or a grid view.</summary>
+        public void SetBehaviors(object target, Behavior[] behaviors) { foreach (var b in behaviors) b?.Attach(target); }
+    }
+
+    /// <summary>Something a behavior manager attaches to a control or view.</summary>
+    public abstract class Behavior
+    {
+        protected internal abstract void Attach(object target);
     }
 }

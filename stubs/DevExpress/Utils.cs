@@ -236,6 +236,14 @@ namespace DevExpress.Utils
     public class SuperToolTip
     {
         public List<object> Items { get; } = new List<object>();
+        public DefaultBoolean AllowHtmlText { get; set; }
+        /// <summary>Fills the tooltip from the setup's title, contents and footer.</summary>
+        public void Setup(SuperToolTipSetupArgs args)
+        {
+            Items.Clear();
+            foreach (var part in new[] { args.Title.Text, args.Contents.Text, args.Footer.Text })
+                if (!string.IsNullOrEmpty(part)) Items.Add(args.AllowHtmlText == DefaultBoolean.True ? SuperToolTipSetupArgs.StripTags(part) : part);
+        }
         public override string ToString() => string.Join(Environment.NewLine, Items);
     }
 
@@ -255,6 +263,33 @@ namespace DevExpress.Utils
         public ToolTipController() { }
         public ToolTipController(IContainer container) : this() { container?.Add(this); }
         public int InitialDelay { get => tip.InitialDelay; set => tip.InitialDelay = value; }
+        public AppearanceObject Appearance { get; } = new AppearanceObject();
+        public AppearanceObject AppearanceTitle { get; } = new AppearanceObject();
+        public bool KeepWhileHovered { get; set; }
+        public ToolTipType ToolTipType { get; set; }
+        /// <summary>Raised while the mouse moves over a control that uses this controller; the handler names what to show.</summary>
+        public event ToolTipControllerGetActiveObjectInfoEventHandler GetActiveObjectInfo;
+        Win.ToolTipControllerBaseWindow toolWindow;
+        object shownFor;
+        /// <summary>Asks GetActiveObjectInfo what to show for the mouse over the control, and shows it.</summary>
+        internal void Attach(Control control, Control source = null)
+        {
+            var src = source ?? control;
+            src.MouseMove += (s, e) =>
+            {
+                if (GetActiveObjectInfo == null) return;
+                var a = new ToolTipControllerGetActiveObjectInfoEventArgs(control, control.PointToClient(src.PointToScreen(e.Location)));
+                GetActiveObjectInfo(this, a);
+                if (a.Info == null) { if (shownFor != null) { tip.Hide(src); shownFor = null; } return; }
+                if (Equals(a.Info.Object, shownFor)) return;
+                shownFor = a.Info.Object;
+                var text = a.Info.SuperTip != null ? a.Info.SuperTip.ToString() : a.Info.Text;
+                tip.Show(text, src, e.Location.X + 12, e.Location.Y + 12, AutoPopDelay);
+                if (toolWindow == null || toolWindow.IsDisposed) toolWindow = new Win.ToolTipControllerBaseWindow();
+                toolWindow.ShownText = text;
+            };
+            src.MouseLeave += (s, e) => { tip.Hide(src); shownFor = null; if (toolWindow != null) toolWindow.ShownText = null; };
+        }
         public int AutoPopDelay { get => tip.AutoPopDelay; set => tip.AutoPopDelay = value; }
         public void SetToolTip(Control control, string text) => tip.SetToolTip(control, text);
         public string GetToolTip(Control control) => tip.GetToolTip(control);

@@ -30,6 +30,9 @@ namespace DevExpress.XtraGrid
         public const int NewItemRowHandle = -2147483647;
         public const int AutoFilterRowHandle = -2147483646;
         internal readonly DataGridView Grid;
+        Utils.ToolTipController toolTipController;
+        /// <summary>The controller that shows tooltips for the grid's cells (it asks GetActiveObjectInfo).</summary>
+        public Utils.ToolTipController ToolTipController { get => toolTipController; set { toolTipController = value; value?.Attach(this, Grid); } }
         BaseView mainView;
         object dataSource; string dataMember = "";
         bool loaded;

@@ -4,6 +4,8 @@
 // "Host=127.0.0.1;Port=55432;Username=postgres;Database=caliber" (stubs/OleDb/start-db.sh starts
 // such a server and prints the line). Without Database there, the program's own database name is
 // used, in lower case. Server, user and password of the program's string are not used.
+// The T-SQL text is rewritten on the way (TSqlToPostgres.cs); the data host's tables and stored
+// procedures (PostgreSQL functions) are the main code's db/ files, loaded by db/setup.sh.
 using System;
 using System.Collections.Generic;
 using System.Configuration;

@@ -7,7 +7,7 @@
 //   WITH (NOLOCK) and (NOLOCK) -> dropped; GETDATE() -> LOCALTIMESTAMP; GETUTCDATE() -> UTC time;
 //   ISNULL(a, b) -> tsql_isnull(a, b) (db/schema.sql; COALESCE that also takes a bit and 1/0);
 //   LEN( -> length(; @@IDENTITY and SCOPE_IDENTITY() -> lastval(); CONVERT(type, x[, style]) ->
-//   CAST(x AS type); SELECT [DISTINCT] TOP n ... -> SELECT ... LIMIT n;
+//   CAST(x AS type) (a date style to text through to_char); SELECT [DISTINCT] TOP n ... -> SELECT ... LIMIT n;
 //   EXEC name a, @p = b -> SELECT * FROM name(a, p => b), also a text that starts with a bare
 //   procedure name. A procedure that the database does not hold answers with an empty result.
 using System;
@@ -30,8 +30,9 @@ namespace System.Data.OleDb
             public override string ToString() => Text;
         }
 
-        /// <summary>What a procedure that the database does not hold answers: no columns, no rows.</summary>
-        public const string EmptyResult = "SELECT WHERE false";
+        /// <summary>What a procedure that the database does not hold answers: no rows, under one
+        /// column that says so (a result without columns would leave a DataSet without its table).</summary>
+        public const string EmptyResult = "SELECT NULL AS procedure_not_written WHERE false";
 
         private static readonly HashSet<string> StatementWords = new HashSet<string>(StringComparer.OrdinalIgnoreCase)
         {
@@ -46,6 +47,13 @@ namespace System.Data.OleDb
             ["money"] = "numeric(19,4)", ["smallmoney"] = "numeric(10,4)", ["nvarchar"] = "varchar", ["nchar"] = "char",
             ["ntext"] = "text", ["tinyint"] = "smallint", ["uniqueidentifier"] = "uuid", ["float"] = "float8",
             ["image"] = "bytea", ["varbinary"] = "bytea", ["int"] = "integer"
+        };
+
+        /// <summary>CONVERT's date styles to text, as to_char formats.</summary>
+        private static readonly Dictionary<string, string> DateStyles = new Dictionary<string, string>
+        {
+            ["1"] = "MM/DD/YY", ["101"] = "MM/DD/YYYY", ["103"] = "DD/MM/YYYY", ["108"] = "HH24:MI:SS", ["110"] = "MM-DD-YYYY",
+            ["111"] = "YYYY/MM/DD", ["112"] = "YYYYMMDD", ["120"] = "YYYY-MM-DD HH24:MI:SS", ["23"] = "YYYY-MM-DD"
         };
 
         /// <summary>The command text as PostgreSQL runs it. procedureExists tells whether the database holds a procedure.</summary>
@@ -164,7 +172,7 @@ namespace System.Data.OleDb
             {
                 var x = t[i];
                 int n = Next(t, i + 1);
-                if (x.Is("dbo") && n < t.Count && t[n].IsSym(".")) { t.RemoveRange(i, n - i + 1); i--; }
+                if ((x.Is("dbo") || (x.Kind == K.QIdent && x.Text == "\"dbo\"")) && n < t.Count && t[n].IsSym(".")) { t.RemoveRange(i, n - i + 1); i--; }
                 else if (x.Is("WITH") && n < t.Count && t[n].IsSym("(") && Next(t, n + 1) < t.Count && t[Next(t, n + 1)].Is("NOLOCK"))
                 {
                     t.RemoveRange(i, Close(t, n) - i + 1); i--;
@@ -198,7 +206,14 @@ namespace System.Data.OleDb
                     if (args.Count < 2) continue;
                     var type = TypeText(args[0]);
                     var repl = new List<Tok> { new Tok(K.Word, "CAST"), new Tok(K.Sym, "(") };
-                    repl.AddRange(args[1]);
+                    var style = args.Count > 2 ? string.Concat(args[2].Select(x => x.Text)).Trim() : "";
+                    if (type.Contains("char") && DateStyles.TryGetValue(style, out var format))
+                    {
+                        repl.Add(new Tok(K.Word, "to_char("));
+                        repl.AddRange(args[1]);
+                        repl.Add(new Tok(K.Str, ", '" + format + "')"));
+                    }
+                    else repl.AddRange(args[1]);
                     repl.Add(new Tok(K.Word, " AS " + type));
                     repl.Add(new Tok(K.Sym, ")"));
                     t.RemoveRange(i, Math.Min(close, t.Count - 1) - i + 1);
@@ -332,6 +347,8 @@ namespace System.Data.OleDb
                     }
                     call = "SELECT * FROM " + name + "(" + string.Join(", ", parts) + ")";
                 }
+                // The next statement may follow without ';' in T-SQL, not in PostgreSQL.
+                if (end < t.Count && Next(t, end) < t.Count && t[Next(t, end)].Kind == K.Word) call += ";";
                 t.RemoveRange(i, end - i);
                 t.Insert(i, new Tok(K.Word, call));
             }

@@ -6,16 +6,20 @@ using System.Threading.Tasks;
 
 namespace SendGridLibraryStandard.Tests
 {
-    // A mail web service on this machine: it keeps the last request and answers with the given
-    // status and body. SENDGRID_HOST points the client at it.
-    public sealed class LocalMailApi : IDisposable
+    // A mail web service on this machine: it keeps the requests and answers with the given
+    // status and body. SENDGRID_HOST points the client at it. One serves the whole run, as a
+    // client, once made for a key, keeps the host it was made with.
+    public sealed class LocalMailApi
     {
+        public static readonly LocalMailApi Shared = new LocalMailApi();
+
         private readonly HttpListener listener = new HttpListener();
         public int Status = 202;
         public string Answer = "";
         public string Path, Authorization, Body;
+        public readonly System.Collections.Generic.List<string> Bodies = new System.Collections.Generic.List<string>();
 
-        public LocalMailApi()
+        private LocalMailApi()
         {
             var probe = new TcpListener(IPAddress.Loopback, 0);
             probe.Start();
@@ -39,6 +43,7 @@ namespace SendGridLibraryStandard.Tests
                 Path = c.Request.Url.AbsolutePath;
                 Authorization = c.Request.Headers["Authorization"];
                 using (var r = new StreamReader(c.Request.InputStream)) Body = r.ReadToEnd();
+                Bodies.Add(Body);
                 c.Response.StatusCode = Status;
                 byte[] b = System.Text.Encoding.UTF8.GetBytes(Answer);
                 c.Response.OutputStream.Write(b, 0, b.Length);
@@ -46,6 +51,10 @@ namespace SendGridLibraryStandard.Tests
             }
         }
 
-        public void Dispose() { listener.Close(); }
+        public LocalMailApi Reset()
+        {
+            Status = 202; Answer = ""; Path = Authorization = Body = null; Bodies.Clear();
+            return this;
+        }
     }
 }

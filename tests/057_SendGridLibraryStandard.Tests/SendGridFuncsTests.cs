@@ -8,16 +8,14 @@ using Xunit;
 
 namespace SendGridLibraryStandard.Tests
 {
-    public class SendGridFuncsTests : IDisposable
+    public class SendGridFuncsTests
     {
-        private readonly LocalMailApi api = new LocalMailApi();
+        private readonly LocalMailApi api = LocalMailApi.Shared.Reset();
 
         public SendGridFuncsTests()
         {
             if (!LoggingService.LogService.IsInitialized) LoggingService.LogService.InitSerilog("tests", k => null);
         }
-
-        public void Dispose() { api.Dispose(); }
 
         // Each test takes its own key, as the client (and the host it was made with) is kept per key.
         private static SendGridFuncs Funcs() => new SendGridFuncs("key-" + Guid.NewGuid().ToString("N"));

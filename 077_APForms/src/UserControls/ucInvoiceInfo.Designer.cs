@@ -1,3 +1,4 @@
+using APForms.Controls;
 using DevExpress.XtraEditors;
 using System;
 using System.Windows.Forms;

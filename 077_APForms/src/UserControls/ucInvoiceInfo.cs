@@ -3,6 +3,7 @@ using Abstracts.General;
 using APBusiness;
 using APBusiness.Functions;
 using APEmptyClasses.Functions;
+using APForms.Controls;
 using APStatic.Enums;
 using APUtilities;
 using APUtilities.Interfaces;

@@ -3,6 +3,7 @@ using Abstracts.General;
 using APApplicationLayer;
 using APBusiness.Models.InvoiceActions;
 using APEmptyClasses.Functions;
+using APForms.EventArguments;
 using APStatic.Enums;
 using APUtilities.Interfaces;
 using Caliber.Exceptions;

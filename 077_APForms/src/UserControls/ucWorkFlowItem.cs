@@ -3,6 +3,7 @@ using Abstracts.General;
 using APBusiness;
 using APBusiness.Models.InvoiceActions;
 using APForms.Forms;
+using APForms.EventArguments;
 using APStatic.Enums;
 using DevExpress.XtraEditors;
 using DevExpress.XtraEditors.Repository;
