@@ -517,6 +517,7 @@ Public Class Enums
         ' Names the Common_Objects files use that no member above stands for.
         CorporateAcct
         PropertyMaxx
+        ProviderInvoice ' clients that only enter provider invoices (never central disbursing)
     End Enum
 
     ''' <summary>
@@ -1501,6 +1502,7 @@ Public Class Enums
         Tenant
         Loan
         ContactList
+        Owner ' a rental owner paid through AP
         ' Names the Common_Objects files use that no member above stands for.
         MgmtCoContactDirListing
         MgmtCoContactOffListing

@@ -61,6 +61,9 @@ namespace DevExpress.XtraEditors
         public virtual string EditorTypeName => properties.EditorTypeName;
         public event EventHandler EditValueChanged;
         public event ChangingEventHandler EditValueChanging;
+        /// <summary>Raised when typed text cannot be turned into a value; the value stays as it was.</summary>
+        public event InvalidValueExceptionEventHandler InvalidValue;
+        protected void RaiseInvalidValue(object value) => InvalidValue?.Invoke(this, new InvalidValueExceptionEventArgs("Invalid value: " + value, value));
         public event ConvertEditValueEventHandler FormatEditValue { add => properties.FormatEditValue += value; remove => properties.FormatEditValue -= value; }
         public event ConvertEditValueEventHandler ParseEditValue { add => properties.ParseEditValue += value; remove => properties.ParseEditValue -= value; }
         public event CustomDisplayTextEventHandler CustomDisplayText { add => properties.CustomDisplayText += value; remove => properties.CustomDisplayText -= value; }
@@ -183,10 +186,16 @@ namespace DevExpress.XtraEditors
             if (mask.MaskType == MaskType.Numeric)
             {
                 string clean = Regex.Replace(text, @"[^\d\.\-,]", "");
-                return decimal.TryParse(clean, NumberStyles.Any, CultureInfo.CurrentCulture, out var d) ? (object)d : EditValue;
+                if (decimal.TryParse(clean, NumberStyles.Any, CultureInfo.CurrentCulture, out var d)) return d;
+                RaiseInvalidValue(text);
+                return EditValue;
             }
             if (IsDateMask(mask.MaskType))
-                return DateTime.TryParse(text, CultureInfo.CurrentCulture, DateTimeStyles.None, out var dt) ? (object)dt : EditValue;
+            {
+                if (DateTime.TryParse(text, CultureInfo.CurrentCulture, DateTimeStyles.None, out var dt)) return dt;
+                RaiseInvalidValue(text);
+                return EditValue;
+            }
             return text;
         }
         protected static bool IsDateMask(MaskType t) => t == MaskType.DateTime || t == MaskType.DateTimeAdvancingCaret || t == MaskType.DateOnly;

@@ -105,6 +105,28 @@ namespace DevExpress.XtraGrid.Views.Base
         public event CustomColumnSortEventHandler CustomColumnSort;
         public event RowFilterEventHandler CustomRowFilter;
         public event EventHandler ColumnFilterChanged;
+        public event RowAllowEventHandler BeforeLeaveRow;
+        public event ValidateRowEventHandler ValidateRow;
+        public event XtraEditors.Controls.BaseContainerValidateEditorEventHandler ValidatingEditor;
+        /// <summary>False when ValidatingEditor refused the value.</summary>
+        internal bool RaiseValidatingEditor(ref object value)
+        {
+            if (ValidatingEditor == null) return true;
+            var e = new XtraEditors.Controls.BaseContainerValidateEditorEventArgs(value);
+            ValidatingEditor(this, e);
+            value = e.Value;
+            return e.Valid;
+        }
+        /// <summary>False when BeforeLeaveRow or ValidateRow keeps the focus in the row.</summary>
+        internal bool RaiseLeavingRow(int rowHandle)
+        {
+            var a = new RowAllowEventArgs(rowHandle, true);
+            BeforeLeaveRow?.Invoke(this, a);
+            if (!a.Allow) return false;
+            var v = new ValidateRowEventArgs(rowHandle, GetRow(rowHandle));
+            ValidateRow?.Invoke(this, v);
+            return v.Valid;
+        }
         public event EventHandler RowCountChanged;
         public event EventHandler StartSorting;
         public event EventHandler EndSorting;
@@ -972,6 +994,11 @@ namespace DevExpress.XtraGrid.Views.Grid
         public event EventHandler ColumnPositionChanged;
         public event EventHandler ColumnWidthChanged;
         public event PopupMenuShowingEventHandler PopupMenuShowing;
+        public event CustomRowCellEditEventHandler CustomRowCellEdit;
+        /// <summary>Raised for each footer cell the view draws (this view draws no footer).</summary>
+        public event FooterCellCustomDrawEventHandler CustomDrawFooterCell;
+        /// <summary>The editor CustomRowCellEdit chose for the cell being edited.</summary>
+        public XtraEditors.Repository.RepositoryItem ActiveCellEdit { get; private set; }
         public event EventHandler ShowCustomizationForm;
         public event EventHandler HideCustomizationForm;
         public event ShowingPopupEditFormEventHandler ShowingPopupEditForm;
@@ -1053,7 +1080,16 @@ namespace DevExpress.XtraGrid.Views.Grid
                 object v = e.Value;
                 var t = c.ColumnType;
                 if (v is string str && t != typeof(string) && t != typeof(object)) { try { v = str.Length == 0 ? null : Convert.ChangeType(str, t, CultureInfo.CurrentCulture); } catch { return; } }
+                if (!RaiseValidatingEditor(ref v)) return;
                 SetRowCellValue(e.RowIndex, c, v);
+            };
+            g.RowValidating += (s, e) => { if (e.RowIndex < RowCount && !syncing && !RaiseLeavingRow(e.RowIndex)) e.Cancel = true; };
+            g.CellBeginEdit += (s, e) =>
+            {
+                if (CustomRowCellEdit == null || e.RowIndex >= RowCount || !(g.Columns[e.ColumnIndex].Tag is GridColumn c)) return;
+                var a = new CustomRowCellEditEventArgs(e.RowIndex, c, c.ColumnEdit);
+                CustomRowCellEdit(this, a);
+                ActiveCellEdit = a.RepositoryItem;
             };
             g.CurrentCellDirtyStateChanged += (s, e) =>
             {

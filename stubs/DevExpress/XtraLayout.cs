@@ -66,6 +66,13 @@ namespace DevExpress.XtraLayout
         public object Tag { get; set; }
         public bool Enabled { get => enabled && (Parent == null || Parent.Enabled); set { enabled = value; Owner?.UpdateLayout(); } }
         public bool Visible { get => visible && (Parent == null || Parent.Visible); set { visible = value; Owner?.UpdateLayout(); } }
+        /// <summary>Whether the item is shown (Always) or hidden (Never); OnlyInCustomization counts as hidden.</summary>
+        public DevExpress.XtraLayout.Utils.LayoutVisibility Visibility
+        {
+            get => visible ? DevExpress.XtraLayout.Utils.LayoutVisibility.Always : DevExpress.XtraLayout.Utils.LayoutVisibility.Never;
+            set => Visible = value == DevExpress.XtraLayout.Utils.LayoutVisibility.Always || value == DevExpress.XtraLayout.Utils.LayoutVisibility.OnlyInRuntime;
+        }
+        public AppearanceObject AppearanceItemCaption { get; } = new AppearanceObject();
         internal virtual LayoutControl Owner => Parent?.Owner;
     }
 
@@ -150,6 +157,7 @@ namespace DevExpress.XtraLayout
                 {
                     var t = item.TextSize.IsEmpty ? TextRenderer.MeasureText(item.Text, Font) : item.TextSize;
                     var cap = new Label { Text = item.Text, AutoSize = false, BackColor = Color.Transparent, Enabled = item.Enabled, Visible = item.Visible };
+                    if (item.AppearanceItemCaption.Options.UseFont) cap.Font = item.AppearanceItemCaption.Font;
                     if (item.TextLocation == Locations.Top) { cap.Bounds = new Rectangle(r.X, r.Y, r.Width, t.Height); r.Y += t.Height + 3; r.Height -= t.Height + 3; }
                     else { cap.Bounds = new Rectangle(r.X, r.Y, t.Width, Math.Max(t.Height, r.Height)); r.X += t.Width + 5; r.Width -= t.Width + 5; }
                     captions.Add(cap); Controls.Add(cap);

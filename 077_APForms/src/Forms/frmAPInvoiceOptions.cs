@@ -66,7 +66,7 @@ namespace APForms.Forms
       }
       catch (Exception ex)
       {
-        new ErrorReporting.Functions().LogError(AlmeVo.Enums.ObjectTypes.AccountsPayable, 
+        new ErrorReporting.Functions().LogError(AlmeVo.Enums.ObjectTypes.Other, 
           0, ex.Message, ex.StackTrace, "LoadOptions", this._userID);
 
         DevExpress.XtraEditors.XtraMessageBox.Show("Error loading options.",
@@ -93,7 +93,7 @@ namespace APForms.Forms
       }
       catch (Exception ex)
       {
-        new ErrorReporting.Functions().LogError(AlmeVo.Enums.ObjectTypes.AccountsPayable,
+        new ErrorReporting.Functions().LogError(AlmeVo.Enums.ObjectTypes.Other,
           0, ex.Message, ex.StackTrace, "Save", this._userID);
 
         DevExpress.XtraEditors.XtraMessageBox.Show("Error saving options.", "Caliber", MessageBoxButtons.OK, MessageBoxIcon.Warning);

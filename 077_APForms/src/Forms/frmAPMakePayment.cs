@@ -39,7 +39,7 @@ namespace APForms.Forms
         {
             // Adjustments and other credits read "Print"; every other payment type, including any
             // added later, falls through to "Post".
-            if (_AppLayer.Invoice.InvoiceDetails.PaymentType == Enums.PaymentTypes.Adjustment || _AppLayer.Invoice.InvoiceDetails.PaymentType == Enums.PaymentTypes.OtherCredit)
+            if (_AppLayer.Invoice.InvoiceDetails.PaymentType == AlmeVo.Enums.PaymentTypes.CreditMemoApplied || _AppLayer.Invoice.InvoiceDetails.PaymentType == AlmeVo.Enums.PaymentTypes.SystemCredit)
                 btnPostPrint.Text = "Print";
             else
                 btnPostPrint.Text = "Post";

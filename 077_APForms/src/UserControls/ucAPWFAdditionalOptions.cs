@@ -100,7 +100,7 @@ namespace APForms.UserControls
                 ErrorReporting.Functions errorReport = new ErrorReporting.Functions();
                 // _userID is never assigned in this class, so the error is always logged with user
                 // 0.
-                errorReport.LogError(AlmeVo.Enums.ObjectTypes.Utility, 0, ex.ToString(), ex.StackTrace, "LoadProcessStageFromStageID", _userID);
+                errorReport.LogError(AlmeVo.Enums.ObjectTypes.Other, 0, ex.ToString(), ex.StackTrace, "LoadProcessStageFromStageID", _userID);
                 DevExpress.XtraEditors.XtraMessageBox.Show("Error occurred while loading the form data.", "Error", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error);
             }
             finally

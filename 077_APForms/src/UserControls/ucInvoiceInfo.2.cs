@@ -184,7 +184,7 @@ namespace APForms.UserControls
 				lPayeeTypes.Add(oOwnerPayeeType);
 
 				//Other Payee
-				Abstracts.AP.APPayeeTypeDisplayObjABS oOtherPayeeType = new APEmptyClasses.Functions.CreateEmptyClass().CreateNewPayeeTypeDisplayObj(AlmeVo.Enums.ObjectTypes.UserList, "Other Payee");
+				Abstracts.AP.APPayeeTypeDisplayObjABS oOtherPayeeType = new APEmptyClasses.Functions.CreateEmptyClass().CreateNewPayeeTypeDisplayObj(AlmeVo.Enums.ObjectTypes.None, "Other Payee");
 				lPayeeTypes.Add(oOtherPayeeType);
 
 				SetComboBoxEditDataSource_THREADSAFE(cbPayeeTypes, lPayeeTypes);
@@ -213,7 +213,7 @@ namespace APForms.UserControls
 			catch (Exception ee)
 			{
 				ErrorReporting.Functions ef = new ErrorReporting.Functions();
-				ef.LogError(AlmeVo.Enums.ObjectTypes.UserList, 0, ee.ToString(), ee.StackTrace, "LoadPaymentGLAccounts", UserID);
+				ef.LogError(AlmeVo.Enums.ObjectTypes.None, 0, ee.ToString(), ee.StackTrace, "LoadPaymentGLAccounts", UserID);
 				erMsg = "Error loading GL Accounts into drop down menu.";
 				return false;
 			}
@@ -334,7 +334,7 @@ namespace APForms.UserControls
             catch (Exception ee)
             {
                 ErrorReporting.Functions ef = new ErrorReporting.Functions();
-                ef.LogError(AlmeVo.Enums.ObjectTypes.UserList, 0, ee.ToString(), ee.StackTrace, "SelectControlValues", UserID);
+                ef.LogError(AlmeVo.Enums.ObjectTypes.None, 0, ee.ToString(), ee.StackTrace, "SelectControlValues", UserID);
                 erMsg = "Error loading existing invoice information.";
                 return false;
             }
@@ -372,7 +372,7 @@ namespace APForms.UserControls
 			catch (Exception ee)
 			{
 				ErrorReporting.Functions ef = new ErrorReporting.Functions();
-				ef.LogError(AlmeVo.Enums.ObjectTypes.UserList, 0, ee.ToString(), ee.StackTrace, "LoadCostCenters", UserID);
+				ef.LogError(AlmeVo.Enums.ObjectTypes.None, 0, ee.ToString(), ee.StackTrace, "LoadCostCenters", UserID);
 				erMsg = "Error loading Cost Centers into drop down menu.";
 				return false;
 			}
@@ -393,7 +393,7 @@ namespace APForms.UserControls
 			catch (Exception ee)
 			{
 				ErrorReporting.Functions ef = new ErrorReporting.Functions();
-				ef.LogError(AlmeVo.Enums.ObjectTypes.UserList, 0, ee.ToString(), ee.StackTrace, "LoadPaymentTerms", UserID);
+				ef.LogError(AlmeVo.Enums.ObjectTypes.None, 0, ee.ToString(), ee.StackTrace, "LoadPaymentTerms", UserID);
 				erMsg = "Error loading Payment Terms into drop down menu.";
 				return false;
 			}
@@ -415,7 +415,7 @@ namespace APForms.UserControls
 			catch (Exception ee)
 			{
 				ErrorReporting.Functions ef = new ErrorReporting.Functions();
-				ef.LogError(AlmeVo.Enums.ObjectTypes.UserList, 0, ee.ToString(), ee.StackTrace, "LoadClients", UserID);
+				ef.LogError(AlmeVo.Enums.ObjectTypes.None, 0, ee.ToString(), ee.StackTrace, "LoadClients", UserID);
 				erMsg = "Error loading Clients into drop down menu.";
 				return false;
 			}
@@ -451,7 +451,7 @@ namespace APForms.UserControls
 			catch (Exception ee)
 			{
 				ErrorReporting.Functions ef = new ErrorReporting.Functions();
-				ef.LogError(AlmeVo.Enums.ObjectTypes.UserList, 0, ee.ToString(), ee.StackTrace, "LoadPayees", UserID);
+				ef.LogError(AlmeVo.Enums.ObjectTypes.None, 0, ee.ToString(), ee.StackTrace, "LoadPayees", UserID);
 				erMsg = "Error loading Payees into drop down menu.";
 				return false;
 			}
@@ -471,7 +471,7 @@ namespace APForms.UserControls
 			catch (Exception ee)
 			{
 				ErrorReporting.Functions ef = new ErrorReporting.Functions();
-				ef.LogError(AlmeVo.Enums.ObjectTypes.UserList, 0, ee.ToString(), ee.StackTrace, "LoadPaymentTypes", UserID);
+				ef.LogError(AlmeVo.Enums.ObjectTypes.None, 0, ee.ToString(), ee.StackTrace, "LoadPaymentTypes", UserID);
 				erMsg = "Error loading Payment Types into drop down menu.";
 				return false;
 			}
@@ -666,7 +666,7 @@ namespace APForms.UserControls
 				//if the payment method field is enabled and the value is nothing, set it to manual
 				if (cbPaymentMethods.Enabled == true && cbPaymentMethods.EditValue == null)
 				{
-					SelectPaymentMethod_THREADSAFE(AlmeVo.Enums.PaymentTypes.Manual);
+					SelectPaymentMethod_THREADSAFE(AlmeVo.Enums.PaymentTypes.ManualCheck);
 				}
 
 				//show the manual payment date field if the payment type is manual
@@ -692,7 +692,7 @@ namespace APForms.UserControls
 
 				//if we're doing a Manual or EFT payment
 				AlmeVo.Enums.PaymentTypes eSelectedType = (AlmeVo.Enums.PaymentTypes)((APUtilities.Models.DisplayObj)cbPaymentMethods.EditValue).ID;
-				if (eSelectedType == AlmeVo.Enums.PaymentTypes.Manual || eSelectedType == AlmeVo.Enums.PaymentTypes.EFT)
+				if (eSelectedType == AlmeVo.Enums.PaymentTypes.ManualCheck || eSelectedType == AlmeVo.Enums.PaymentTypes.ACH)
 				{
 					//show the date
 					lci_dtpPaymentDate.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always;
@@ -710,7 +710,7 @@ namespace APForms.UserControls
 				}
 
 				//if we're doing a manual payment
-				if (eSelectedType == AlmeVo.Enums.PaymentTypes.Manual)
+				if (eSelectedType == AlmeVo.Enums.PaymentTypes.ManualCheck)
 				{
 					//show the check number field
 					lci_txtCheckNumber.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always;
@@ -719,7 +719,7 @@ namespace APForms.UserControls
 			catch (Exception ee)
 			{
 				ErrorReporting.Functions ef = new ErrorReporting.Functions();
-				ef.LogError(AlmeVo.Enums.ObjectTypes.UserList, 0, ee.ToString(), ee.StackTrace, "ValidateControls", UserID);
+				ef.LogError(AlmeVo.Enums.ObjectTypes.None, 0, ee.ToString(), ee.StackTrace, "ValidateControls", UserID);
 				DevExpress.XtraEditors.XtraMessageBox.Show("Error validating form controls.", "AP Invoice Info", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error);
 			}
 		}
@@ -753,7 +753,7 @@ namespace APForms.UserControls
 			AlmeVo.Enums.PaymentTypes eSelectedType = (AlmeVo.Enums.PaymentTypes)((APUtilities.Models.DisplayObj)cbPaymentMethods.EditValue).ID;
 
 			//run checks if we're set to manual or EFT
-			if (eSelectedType == AlmeVo.Enums.PaymentTypes.Manual || eSelectedType == AlmeVo.Enums.PaymentTypes.EFT)
+			if (eSelectedType == AlmeVo.Enums.PaymentTypes.ManualCheck || eSelectedType == AlmeVo.Enums.PaymentTypes.ACH)
 			{
 				// Manual and EFT both need a payment date; only Manual also needs a check number.
 				if (dtpPaymentDate.EditValue == null)
@@ -762,7 +762,7 @@ namespace APForms.UserControls
 					return false;
 				}
 
-				if (eSelectedType == AlmeVo.Enums.PaymentTypes.Manual)
+				if (eSelectedType == AlmeVo.Enums.PaymentTypes.ManualCheck)
 				{
 					if (string.IsNullOrEmpty(txtCheckNumber.Text))
 					{
@@ -841,7 +841,7 @@ namespace APForms.UserControls
 									lFilteredPayees.Add(oPayee);
 								}
 							}
-							else if (eSelectedPayeeType == AlmeVo.Enums.ObjectTypes.UserList)
+							else if (eSelectedPayeeType == AlmeVo.Enums.ObjectTypes.None)
 							{
 								// Other payees with ClientID 0 are shared across clients, so they
 								// are offered for every client alongside the ones tied to the
@@ -886,7 +886,7 @@ namespace APForms.UserControls
 			catch (Exception ee)
 			{
 				ErrorReporting.Functions ef = new ErrorReporting.Functions();
-				ef.LogError(AlmeVo.Enums.ObjectTypes.UserList, 0, ee.ToString(), ee.StackTrace, "FilterPayees", UserID);
+				ef.LogError(AlmeVo.Enums.ObjectTypes.None, 0, ee.ToString(), ee.StackTrace, "FilterPayees", UserID);
 				DevExpress.XtraEditors.XtraMessageBox.Show("Error occurred while filtering Payees.", "AP Invoice Info", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error);
 			}
 		}

@@ -40,7 +40,7 @@ public partial class ucInvoiceInfo : DevExpress.XtraEditors.XtraUserControl, APU
         }
         catch (Exception ex)
         {
-            new ErrorReporting.Functions().LogError(AlmeVo.Enums.ObjectTypes.NA, 0, ex.ToString(), ex.StackTrace, "FilterGLAccounts", UserID);
+            new ErrorReporting.Functions().LogError(AlmeVo.Enums.ObjectTypes.None, 0, ex.ToString(), ex.StackTrace, "FilterGLAccounts", UserID);
         }
     }
 
@@ -94,7 +94,7 @@ public partial class ucInvoiceInfo : DevExpress.XtraEditors.XtraUserControl, APU
         }
         catch (Exception ex)
         {
-            new ErrorReporting.Functions().LogError(AlmeVo.Enums.ObjectTypes.NA, 0, ex.ToString(), ex.StackTrace, "FilterCostCenters", UserID);
+            new ErrorReporting.Functions().LogError(AlmeVo.Enums.ObjectTypes.None, 0, ex.ToString(), ex.StackTrace, "FilterCostCenters", UserID);
         }
     }
 
@@ -131,7 +131,7 @@ public partial class ucInvoiceInfo : DevExpress.XtraEditors.XtraUserControl, APU
             Boolean bIncludesCD = false;
             foreach (DisplayObj d in _PaymentTypes)
             {
-                if (d.ID == (int)AlmeVo.Enums.PaymentTypes.CentralDisbursement)
+                if (d.ID == (int)AlmeVo.Enums.PaymentTypes.CentralDisbursing)
                 {
                     bIncludesCD = true;
                     //Remove it if Central Disbursement is no longer allowed
@@ -149,9 +149,9 @@ public partial class ucInvoiceInfo : DevExpress.XtraEditors.XtraUserControl, APU
             if ((enableCD) && (!bIncludesCD))
             {
                 // The entry is added with ID -3, but the check above looks for the
-                // CentralDisbursement enum value. The two must stay equal, or the entry is added
+                // CentralDisbursing enum value. The two must stay equal, or the entry is added
                 // again on every client change and never removed.
-                DisplayObj disbursment = new(-3, GetEnumDescription(AlmeVo.Enums.PaymentTypes.CentralDisbursement));
+                DisplayObj disbursment = new(-3, GetEnumDescription(AlmeVo.Enums.PaymentTypes.CentralDisbursing));
                 _PaymentTypes.Add(disbursment);
             }
 
@@ -163,7 +163,7 @@ public partial class ucInvoiceInfo : DevExpress.XtraEditors.XtraUserControl, APU
         }
         catch (Exception ex)
         {
-            new ErrorReporting.Functions().LogError(AlmeVo.Enums.ObjectTypes.NA, 0, ex.ToString(), ex.StackTrace, "FilterPaymentMethods", UserID);
+            new ErrorReporting.Functions().LogError(AlmeVo.Enums.ObjectTypes.None, 0, ex.ToString(), ex.StackTrace, "FilterPaymentMethods", UserID);
             DevExpress.XtraEditors.XtraMessageBox.Show("Error occurred while filters Payment Methods.", "AP Invoice Info", MessageBoxButtons.OK, MessageBoxIcon.Error);
         }
     }
@@ -211,7 +211,7 @@ public partial class ucInvoiceInfo : DevExpress.XtraEditors.XtraUserControl, APU
         }
         catch (Exception ex)
         {
-            new ErrorReporting.Functions().LogError(AlmeVo.Enums.ObjectTypes.NA, 0, ex.ToString(), ex.StackTrace, "FilterVendorMessages", UserID);
+            new ErrorReporting.Functions().LogError(AlmeVo.Enums.ObjectTypes.None, 0, ex.ToString(), ex.StackTrace, "FilterVendorMessages", UserID);
             DevExpress.XtraEditors.XtraMessageBox.Show("Error occurred while filtering Vendor Messages.", "AP Invoice Info", MessageBoxButtons.OK, MessageBoxIcon.Error);
         }
     }
@@ -333,7 +333,7 @@ public partial class ucInvoiceInfo : DevExpress.XtraEditors.XtraUserControl, APU
         }
         catch (Exception ex)
         {
-            new ErrorReporting.Functions().LogError(AlmeVo.Enums.ObjectTypes.NA, 0, ex.ToString(), ex.StackTrace, "LoadSettings", UserID);
+            new ErrorReporting.Functions().LogError(AlmeVo.Enums.ObjectTypes.None, 0, ex.ToString(), ex.StackTrace, "LoadSettings", UserID);
             erMsg = "Error occurred while loading settings.";
             return false;
         }
@@ -464,7 +464,7 @@ public partial class ucInvoiceInfo : DevExpress.XtraEditors.XtraUserControl, APU
         }
         catch (Exception ex)
         {
-            new ErrorReporting.Functions().LogError(AlmeVo.Enums.ObjectTypes.NA, 0, ex.ToString(), ex.StackTrace, "btnViewVendors_Click", UserID);
+            new ErrorReporting.Functions().LogError(AlmeVo.Enums.ObjectTypes.None, 0, ex.ToString(), ex.StackTrace, "btnViewVendors_Click", UserID);
         }
         finally { System.Windows.Forms.Application.DoEvents(); }
     }
@@ -519,7 +519,7 @@ public partial class ucInvoiceInfo : DevExpress.XtraEditors.XtraUserControl, APU
         }
         catch (Exception ex)
         {
-            new ErrorReporting.Functions().LogError(AlmeVo.Enums.ObjectTypes.NA, 0, ex.ToString(), ex.StackTrace, "SetVendorControlsState", UserID);
+            new ErrorReporting.Functions().LogError(AlmeVo.Enums.ObjectTypes.None, 0, ex.ToString(), ex.StackTrace, "SetVendorControlsState", UserID);
             DevExpress.XtraEditors.XtraMessageBox.Show("Error occurred while setting Vendor Control State.", "AP Invoice Info", MessageBoxButtons.OK, MessageBoxIcon.Error);
         }
     }
@@ -666,9 +666,9 @@ public partial class ucInvoiceInfo : DevExpress.XtraEditors.XtraUserControl, APU
         if (GetLookupEditSelectedValue_THREADSAFE(cbPaymentMethods) != null)
             APInvoiceDetails.PaymentType = (AlmeVo.Enums.PaymentTypes)((DisplayObj)GetLookupEditSelectedValue_THREADSAFE(cbPaymentMethods)).ID;
 
-        // A manual payment date is stored only for Check and NFS. A check number is stored only
+        // A manual payment date is stored only for Check and ACH. A check number is stored only
         // for Check. int.Parse throws on text that is not a whole number.
-        if ((APInvoiceDetails.PaymentType == AlmeVo.Enums.PaymentTypes.Check) || (APInvoiceDetails.PaymentType == AlmeVo.Enums.PaymentTypes.NFS))
+        if ((APInvoiceDetails.PaymentType == AlmeVo.Enums.PaymentTypes.Check) || (APInvoiceDetails.PaymentType == AlmeVo.Enums.PaymentTypes.ACH))
         {
             APInvoiceDetails.ManualPaymentDate = GetDateEditSelectedValue_THREADSAFE(dtpPaymentDate);
 
@@ -802,7 +802,7 @@ public partial class ucInvoiceInfo : DevExpress.XtraEditors.XtraUserControl, APU
         }
         catch (Exception ex)
         {
-            new ErrorReporting.Functions().LogError(AlmeVo.Enums.ObjectTypes.NA, 0, ex.ToString(), ex.StackTrace, "LoadDates", iUserID);
+            new ErrorReporting.Functions().LogError(AlmeVo.Enums.ObjectTypes.None, 0, ex.ToString(), ex.StackTrace, "LoadDates", iUserID);
             erMsg = "Error loading existing invoice information.";
             return false;
         }

@@ -9,7 +9,6 @@ namespace APForms.UserControls
     using APUtilities.Interfaces;
     using DevExpress.XtraEditors;
     using Caliber.Exceptions;
-    using static DevExpress.XtraEditors.Mask.MaskSettings;
     using static DevExpress.XtraEditors.PopupBaseEdit;
     using DevExpress.XtraLayout;
 

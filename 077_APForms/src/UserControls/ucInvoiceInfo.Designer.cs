@@ -165,7 +165,7 @@ namespace APForms.UserControls {
                 return;
             }
             try {
-                if (((Abstracts.AP.APPayeeTypeDisplayObjABS)(this.cbPayeeTypes.EditValue)).PayeeType != AlmeVo.Enums.ObjectTypes.Payee) {
+                if (((Abstracts.AP.APPayeeTypeDisplayObjABS)(this.cbPayeeTypes.EditValue)).PayeeType != AlmeVo.Enums.ObjectTypes.Vendor) {
                     return;
                 }
                 _ManualSetPayee = true;

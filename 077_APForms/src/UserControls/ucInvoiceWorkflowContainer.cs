@@ -9,6 +9,7 @@ using APUtilities.Interfaces;
 using Caliber.Exceptions;
 using DevExpress.XtraEditors;
 using static AlmeVo.Enums;
+using WorkFlowActionTypes = APStatic.Enums.APEnums.WorkFlowActionTypes;
 using System;
 using System.Collections.Generic;
 using System.Data;

@@ -1,0 +1,82 @@
+// Stand-in for the DevExpress WinForms suite: event arguments of grid views for validating and leaving rows,
+// choosing a cell's editor and drawing footer cells, and of editors for refused values. Only the members the
+// project's files call.
+using System;
+using System.Drawing;
+using DevExpress.Utils;
+using DevExpress.Utils.Drawing;
+using DevExpress.XtraEditors.Repository;
+using DevExpress.XtraGrid.Columns;
+
+namespace DevExpress.XtraGrid.Views.Base
+{
+    public enum ShowButtonModeEnum { Default = 0, ShowAlways, ShowForFocusedRow, ShowForFocusedCell, ShowOnlyInEditor }
+
+    public class RowAllowEventArgs : EventArgs
+    {
+        public RowAllowEventArgs(int rowHandle, bool allow) { RowHandle = rowHandle; Allow = allow; }
+        public int RowHandle { get; }
+        public bool Allow { get; set; }
+    }
+    public delegate void RowAllowEventHandler(object sender, RowAllowEventArgs e);
+
+    public class ValidateRowEventArgs : EventArgs
+    {
+        public ValidateRowEventArgs(int rowHandle, object row) { RowHandle = rowHandle; Row = row; }
+        public int RowHandle { get; }
+        public object Row { get; }
+        public bool Valid { get; set; } = true;
+        public string ErrorText { get; set; } = "";
+    }
+    public delegate void ValidateRowEventHandler(object sender, ValidateRowEventArgs e);
+}
+
+namespace DevExpress.XtraGrid.Views.Grid
+{
+    public class CustomRowCellEditEventArgs : EventArgs
+    {
+        public CustomRowCellEditEventArgs(int rowHandle, GridColumn column, RepositoryItem item) { RowHandle = rowHandle; Column = column; RepositoryItem = item; }
+        public int RowHandle { get; }
+        public GridColumn Column { get; }
+        /// <summary>The editor the cell uses; a handler may name another.</summary>
+        public RepositoryItem RepositoryItem { get; set; }
+    }
+    public delegate void CustomRowCellEditEventHandler(object sender, CustomRowCellEditEventArgs e);
+
+    public class FooterCellCustomDrawEventArgs : EventArgs
+    {
+        public FooterCellCustomDrawEventArgs(GraphicsCache cache, GridColumn column, Rectangle bounds, AppearanceObject appearance) { Cache = cache; Column = column; Bounds = bounds; Appearance = appearance; }
+        public GraphicsCache Cache { get; }
+        public Graphics Graphics => Cache?.Graphics;
+        public GridColumn Column { get; }
+        public Rectangle Bounds { get; }
+        public AppearanceObject Appearance { get; }
+        public bool Handled { get; set; }
+    }
+    public delegate void FooterCellCustomDrawEventHandler(object sender, FooterCellCustomDrawEventArgs e);
+}
+
+namespace DevExpress.XtraEditors.Controls
+{
+    public enum ExceptionMode { Default = 0, DisplayError, ThrowException, NoAction, Ignore }
+
+    /// <summary>An edited value that could not be accepted.</summary>
+    public class BaseContainerValidateEditorEventArgs : EventArgs
+    {
+        public BaseContainerValidateEditorEventArgs(object value) { Value = value; }
+        public object Value { get; set; }
+        public bool Valid { get; set; } = true;
+        public string ErrorText { get; set; } = "";
+    }
+    public delegate void BaseContainerValidateEditorEventHandler(object sender, BaseContainerValidateEditorEventArgs e);
+
+    public class InvalidValueExceptionEventArgs : EventArgs
+    {
+        public InvalidValueExceptionEventArgs(string errorText, object value) { ErrorText = errorText; Value = value; }
+        public string ErrorText { get; set; }
+        public object Value { get; }
+        public ExceptionMode ExceptionMode { get; set; } = ExceptionMode.DisplayError;
+        public Exception Exception => new FormatException(ErrorText);
+    }
+    public delegate void InvalidValueExceptionEventHandler(object sender, InvalidValueExceptionEventArgs e);
+}
