@@ -120,6 +120,8 @@ CREATE TABLE IF NOT EXISTS MgmtCoSettings (
   OnlyShowLast4Digits boolean NOT NULL DEFAULT false,
   LogoBLOB bytea
 );
+-- The AP settings the invoice entry reads with the company's (added later, so an existing database gets them too).
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS APGLSettingID varchar(10), ADD COLUMN IF NOT EXISTS APAppendLongDesc boolean;
 
 -- Associations (clients of the management company).
 CREATE TABLE IF NOT EXISTS Clients (

@@ -293,12 +293,12 @@ Public Class AlertEngine
                                 ' the subscription is immediate. The change is made on the shared
                                 ' alert and carries over to later users.
                                 If xNullFunctions.dNull(noteParams.Alert.DisplayOn) <= Date.Now Then
-                                    noteParams.Alert.DisplayOn = xNullFunctions.dNull()
+                                    noteParams.Alert.DisplayOn = xNullFunctions.dNull(Nothing)
                                 End If
 
                                 ' An empty DisplayOn creates the subscription with a NULL display
                                 ' date. A later date goes through the parameterised call below.
-                                If xNullFunctions.dNull(noteParams.Alert.DisplayOn) <= xNullFunctions.dNull() Then
+                                If xNullFunctions.dNull(noteParams.Alert.DisplayOn) <= xNullFunctions.dNull(Nothing) Then
                                     sSQL = "EXEC [CreateAlertSubscription] " & xNullFunctions.iNull(Usr, 1) & ", " & xNullFunctions.iNull(noteParams.Alert.AlertID, 1) & ", NULL"
 
                                     If Not mLocalDT.ExecuteSQL(sSQL, erMsg) Then
@@ -683,10 +683,10 @@ Public Class AlertEngine
                         bSaved = True
                         If alt.AlertID <> 0 Then
                             If xNullFunctions.dNull(alt.DisplayOn) <= Date.Now Then
-                                alt.DisplayOn = xNullFunctions.dNull()
+                                alt.DisplayOn = xNullFunctions.dNull(Nothing)
                             End If
 
-                            If xNullFunctions.dNull(alt.DisplayOn) <= xNullFunctions.dNull() Then
+                            If xNullFunctions.dNull(alt.DisplayOn) <= xNullFunctions.dNull(Nothing) Then
                                 sSQL = "EXEC [CreateAlertSubscription] " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1) & ", " & xNullFunctions.iNull(alt.AlertID, 1) & ", NULL"
 
                                 If Not mLocalDT.ExecuteSQL(sSQL, sMsg) Then
@@ -804,14 +804,14 @@ Public Class AlertEngine
                             Return False
                         End If
                         For Each drow As DataRow In ds2.Tables("Users").Rows
-                            eList.Add(New Common_Objects.Employee(drow))
+                            eList.Add(New Common_Objects.Employee(drow, Nothing))
                         Next
 
                         If eList.Count > 0 Then
                             AddLog("310")
                             For Each EE As Common_Objects.Employee In eList
                                 If EE.Active < 0 Then
-                                    If xNullFunctions.dNull(alt.DisplayOn) <= xNullFunctions.dNull() Then
+                                    If xNullFunctions.dNull(alt.DisplayOn) <= xNullFunctions.dNull(Nothing) Then
                                         sSQL = "EXEC [CreateAlertSubscription] " & xNullFunctions.iNull(EE.EmployeeID, 1) & ", " & xNullFunctions.iNull(alt.AlertID, 1) & ", NULL"
 
                                         If Not mLocalDT.ExecuteSQL(sSQL, sMsg) Then
@@ -880,7 +880,7 @@ Public Class AlertEngine
             Dim sSQL As String = ""
             Dim erMsg As String = ""
 
-            If xNullFunctions.dNull(dDisplayOn) <= xNullFunctions.dNull() Then
+            If xNullFunctions.dNull(dDisplayOn) <= xNullFunctions.dNull(Nothing) Then
                 sSQL = "EXEC [CreateSubscriptions] " & xNullFunctions.iNull(iAlertType, 1) & ", " & xNullFunctions.iNull(iAlertID, 1) & ", " & xNullFunctions.iNull(iClientID, 1) & ", NULL"
 
                 If Not dDT.ExecuteSQL(sSQL, erMsg) Then
@@ -1448,7 +1448,7 @@ Public Class AlertEngine
                         If isBeta Then
                             Dim bSwitchActive As Boolean = False
                             Dim sTempEmail As String = String.Empty
-                            Dim esetting As EmailLibrary.Classes.EmailSetting = EmailLibrary.Email.GetEmailSetting(cp, EmailLibrary.Email.EmailSettingTypes.Global, False, _
+                            Dim esetting As EmailLibrary.Classes.EmailSetting = EmailLibrary.Email.GetEmailSetting(cp, EmailLibrary.Email.EmailSettingTypes.Alert, False, _
                                                                                              SharedObjects.Globals.gUsr.RefID, bSwitchActive, sTempEmail)
                             fromAdd = esetting.From
                             replyTo = esetting.ReplyTo
@@ -1459,7 +1459,7 @@ Public Class AlertEngine
                                 Dim bHasGlobal As Boolean = False
                                 If em.Settings.Count > 0 Then
                                     For Each es As EmailFactory.Email.Setting In em.Settings
-                                        If es.Type = EmailFactory.Email.Setting.EmailSettingTypes.Global Then
+                                        If es.Type = EmailFactory.Email.Setting.EmailSettingTypes.Alert Then
                                             setting = es
                                             bHasGlobal = True
                                             Exit For
@@ -1548,7 +1548,7 @@ Public Class AlertEngine
                         ' Any setup error skips every recipient. Only the collected errors are
                         ' reported.
                         If Not emailErrors Then
-                            Dim oELib As New EmailLibrary.Email(cp)
+                            Dim oELib As New EmailLibrary.Email(cp, EmailLibrary.Email.EmailProviders.SendGrid)
                             For Each es As GatewaySub In emls
                                 Dim msgstr As String = ""
                                 Dim bSuccess As Boolean = True
@@ -1599,7 +1599,7 @@ Public Class AlertEngine
                                             msg.To.Add(New MailAddress(es.EmailAddress))
 
                                             If isBeta Then
-                                                Dim response As EmailLibrary.Classes.Response = oELib.Send(msg, Nothing, Nothing, Nothing)
+                                                Dim response As EmailLibrary.Classes.EmailAlertHelper = oELib.Send(msg, Nothing, Nothing, Nothing)
                                                 If Not response.Successful Then bSuccess = False
                                             Else
                                                 sender.Send(msg)
@@ -1675,7 +1675,7 @@ Public Class AlertEngine
                     If isBeta Then
                         Dim bSwitchActive As Boolean = False
                         Dim sTempEmail As String = String.Empty
-                        Dim esetting As EmailLibrary.Classes.EmailSetting = EmailLibrary.Email.GetEmailSetting(cp, EmailLibrary.Email.EmailSettingTypes.Global, False, _
+                        Dim esetting As EmailLibrary.Classes.EmailSetting = EmailLibrary.Email.GetEmailSetting(cp, EmailLibrary.Email.EmailSettingTypes.Alert, False, _
                                                                                          SharedObjects.Globals.gUsr.RefID, bSwitchActive, sTempEmail)
                         fromAdd = esetting.From
                         replyTo = esetting.ReplyTo
@@ -1686,7 +1686,7 @@ Public Class AlertEngine
                             Dim bsetting As Boolean = False
                             If em.Settings.Count > 0 Then
                                 For Each es As EmailFactory.Email.Setting In em.Settings
-                                    If es.Type = EmailFactory.Email.Setting.EmailSettingTypes.Global Then
+                                    If es.Type = EmailFactory.Email.Setting.EmailSettingTypes.Alert Then
                                         setting = es
                                         bsetting = True
                                         Exit For
@@ -1826,9 +1826,9 @@ Public Class AlertEngine
                                         End If
                                     Next
 
-                                    Dim oELib As New EmailLibrary.Email(cp)
+                                    Dim oELib As New EmailLibrary.Email(cp, EmailLibrary.Email.EmailProviders.SendGrid)
                                     If isBeta Then
-                                        Dim response As EmailLibrary.Classes.Response = oELib.Send(msg, Nothing, Nothing, Nothing)
+                                        Dim response As EmailLibrary.Classes.EmailAlertHelper = oELib.Send(msg, Nothing, Nothing, Nothing)
                                         If Not response.Successful Then bSuccess = False
                                     Else
                                         sender.Send(msg)
@@ -1936,7 +1936,7 @@ Public Class AlertEngine
         Dim sw As Stopwatch = Stopwatch.StartNew
         Try
             Dim globalsmtphost As String = ""
-            Globals.DT.SelectScalarString("EXEC GetEmailSMTPHost", globalsmtphost)
+            Globals.DT.SelectScalarString("EXEC GetEmailSMTPHost", globalsmtphost, "")
 
             Dim Email As EmailFactory.Email
             Email = New EmailFactory.Email(False)
@@ -1987,7 +1987,7 @@ Public Class AlertEngine
         Try
 
             Dim globalsmtphost As String = ""
-            Globals.DT.SelectScalarString("EXEC GetEmailSMTPHost", globalsmtphost)
+            Globals.DT.SelectScalarString("EXEC GetEmailSMTPHost", globalsmtphost, "")
 
             Dim sSQL As String = ""
             Dim Email As New EmailFactory.Email(False)

@@ -62,7 +62,7 @@ Partial Public Class frmAlerts
 						' Write off the error since we presume an error with not setting it
 						Dim strError As String = "Count: " & mOffCount.ToString
 						Dim strErrMsg As String = ""
-						If Not Globals.DT.InsertError(StaticObjects.Classes.Enums.ErrorLogTypes.Status, strError, strErrMsg) Then
+						If Not Globals.DT.InsertError(StaticObjects.Classes.Enums.ErrorLogTypes.AlertOffCount, strError, strErrMsg) Then
 							MsgBox(strErrMsg, MsgBoxStyle.Exclamation)
 							Exit Sub
 						End If

@@ -20,7 +20,7 @@ Partial Public Class frmAlerts
     Private Sub CheckForUpdatedAlerts()
 
         MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "Toolboxes.Alerts", False)
-        Dim stopWatch = Stopwatch.StartNew()
+        Dim stopWatch = Diagnostics.Stopwatch.StartNew()
         Try
             Try
 
@@ -106,7 +106,7 @@ Partial Public Class frmAlerts
 
     Private Sub DisplayAlerts()
         MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "Toolboxes.Alerts", False)
-        Dim stopWatch = Stopwatch.StartNew()
+        Dim stopWatch = Diagnostics.Stopwatch.StartNew()
         Try
 
             ' While either flag is set, mLoadedAlerts is left alone and keeps growing, so clearing
@@ -135,7 +135,7 @@ Partial Public Class frmAlerts
 
     Private Function GridContainsAlert(iAlertID As Integer) As Boolean
         MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "Toolboxes.Alerts", New Object() {iAlertID}, False)
-        Dim stopWatch = Stopwatch.StartNew()
+        Dim stopWatch = Diagnostics.Stopwatch.StartNew()
         Try
 
             Try
@@ -165,7 +165,7 @@ Partial Public Class frmAlerts
     ''' </summary>
     Private Function GetParamsForGetAlerts(dBaseDate As DateTime) As System.Data.OleDb.OleDbParameter()
         MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "Toolboxes.Alerts", New Object() {dBaseDate}, False)
-        Dim stopWatch = Stopwatch.StartNew()
+        Dim stopWatch = Diagnostics.Stopwatch.StartNew()
         Try
 
             Dim alP As New ArrayList
@@ -184,7 +184,7 @@ Partial Public Class frmAlerts
 
     Private Function GetAlerts(baseDate As Date, ByRef dsT As DataSet) As Boolean
         MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "Toolboxes.Alerts", New Object() {baseDate, dsT}, False)
-        Dim stopWatch = Stopwatch.StartNew()
+        Dim stopWatch = Diagnostics.Stopwatch.StartNew()
         Try
             Try
 
@@ -226,7 +226,7 @@ Partial Public Class frmAlerts
     ''' </summary>
     Private Sub SnoozeFromDevExpress(ar As ArrayList)
         MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "Toolboxes.Alerts", New Object() {ar}, False)
-        Dim stopWatch = Stopwatch.StartNew()
+        Dim stopWatch = Diagnostics.Stopwatch.StartNew()
         Try
 
             If ar IsNot Nothing AndAlso ar.Count > 0 Then
@@ -270,7 +270,7 @@ Partial Public Class frmAlerts
     ''' </summary>
     Private Sub SnoozeFromDataGrid()
         MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "Toolboxes.Alerts", False)
-        Dim stopWatch = Stopwatch.StartNew()
+        Dim stopWatch = Diagnostics.Stopwatch.StartNew()
         Try
 
 
@@ -316,7 +316,7 @@ Partial Public Class frmAlerts
     ''' </summary>
     Private Sub OpenAlert(ar As ArrayList)
         MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "Toolboxes.Alerts", New Object() {ar}, False)
-        Dim stopWatch = Stopwatch.StartNew()
+        Dim stopWatch = Diagnostics.Stopwatch.StartNew()
         Try
 
             If ar IsNot Nothing AndAlso ar.Count > 0 Then

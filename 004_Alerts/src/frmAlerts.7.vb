@@ -20,7 +20,7 @@ Partial Public Class frmAlerts
     Private Sub NoteAlert(iRefType As Integer, iRefID As Integer, ByVal lUserIDs As List(Of Integer), ByVal lRoleIDs As List(Of Integer), iClientID As Integer, iNoteID As Integer, bSetDisplayOn As Boolean, dDisplayDate As Date)
         ' The logger's Using block spans the whole method, so its timing covers the lookups and
         ' the send. It is disposed on every exit path, including Exit Try.
-        Using Logger As Logging.MethodTimeLogger = Logging.MethodTimeLogger.Create("Toolboxes.Alerts")
+        Using Logger As New LoggingService.MethodTimeLogger(System.Reflection.MethodBase.GetCurrentMethod(), "Toolboxes.Alerts")
             Dim newAlert As Alert
             Dim sErrorMessage As String = ""
             Dim sText As String = ""

@@ -43,7 +43,7 @@ Partial Public Class frmAlerts
                                 ByVal dDisplayDate As Date)
         ' The timer logs every argument. Because it sits in a Using block, it is disposed on each
         ' Exit Sub below as well as on normal completion.
-        Using _MTIC As New MethodTimeLogger("Toolboxes.Alerts", MethodInfo.GetCurrentMethod(), iRefType, iRefID, lUserIDs, lRoleIDs, iClientID, iNoteID, bSetDisplayOn, dDisplayDate)
+        Using _MTIC As New MethodTimeLogger(MethodInfo.GetCurrentMethod().Name, "Toolboxes.Alerts", iRefType, iRefID, lUserIDs, lRoleIDs, iClientID, iNoteID, bSetDisplayOn, dDisplayDate)
             ' Any exception, including one from ProcessNoteAlert, ends the method silently with no
             ' alert and no message.
             Try
@@ -372,7 +372,7 @@ Partial Public Class frmAlerts
 
                 ' This is reached only when a message was built, because every failure path above
                 ' exits first.
-                AlertEngine(DT).ProcessNoteAlert(a, lUserIDs, lRoleIDs, iClientID, bNotifyOnNoteAlertSetting)
+                Globals.AlertEngine(DT).ProcessNoteAlert(a, lUserIDs, lRoleIDs, iClientID, bNotifyOnNoteAlertSetting)
             Catch ex As Exception
 
             End Try
@@ -391,7 +391,7 @@ Partial Public Class frmAlerts
                               ByVal rDate As Date, _
                               ByVal iNoteID As Integer)
         ' The timer logs the arguments and is disposed however the method ends.
-        Using _MTIC As New MethodTimeLogger("Toolboxes.Alerts", MethodInfo.GetCurrentMethod(), iRefType, iRefID, sMessage, rDate, iNoteID)
+        Using _MTIC As New MethodTimeLogger(MethodInfo.GetCurrentMethod().Name, "Toolboxes.Alerts", iRefType, iRefID, sMessage, rDate, iNoteID)
             ' Exceptions here are swallowed. A failure leaves no reminder and shows no message.
             Try
                 Dim a As New Alert
@@ -411,7 +411,7 @@ Partial Public Class frmAlerts
                 ' raised.
                 If s <> "" Then
                     a.AlertText = s
-                    AlertEngine(DT).ProcessAlert(a, False)
+                    Globals.AlertEngine(DT).ProcessAlert(a, False)
                 End If
             Catch ex As Exception
 

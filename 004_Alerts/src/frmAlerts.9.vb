@@ -43,7 +43,7 @@ Partial Public Class frmAlerts
 
                         'Find the Client Name
                         Dim alParams As New ArrayList
-                        alParams.Add(BuildParam(OleDbType.Integer, iRefID, "@ClientID", ParameterDirection.Input, 0))
+                        alParams.Add(BuildParam.BuildParam(OleDbType.Integer, iRefID, "@ClientID", ParameterDirection.Input, 0))
                         If Not DT.ExecuteSPScalarObject("[GetClientNameFromClientID]", CType(alParams.ToArray(GetType(OleDbParameter)), OleDbParameter()), oResult, sErrorMsg) Then
                             MsgBox(sErrorMsg, MsgBoxStyle.Exclamation, gBrandName)
                             Return ""
@@ -62,7 +62,7 @@ Partial Public Class frmAlerts
                     Case 3 ' Unit
                         Dim rAddressCount As New DataSet
                         Dim alParams As New ArrayList
-                        alParams.Add(BuildParam(OleDbType.Integer, iRefID, "@UnitID", ParameterDirection.Input, 0))
+                        alParams.Add(BuildParam.BuildParam(OleDbType.Integer, iRefID, "@UnitID", ParameterDirection.Input, 0))
                         If Not DT.ExecuteSPFill("[GetUnitAddressForAlertNotification]", CType(alParams.ToArray(GetType(OleDbParameter)), OleDbParameter()), "Address", rAddressCount, sErrorMsg) Then
                             MsgBox(sErrorMsg, MsgBoxStyle.Exclamation, gBrandName)
                             Return ""
@@ -94,7 +94,7 @@ Partial Public Class frmAlerts
                         Dim sViolationNumber As String = ""
 
                         Dim alParams As New ArrayList
-                        alParams.Add(BuildParam(OleDbType.Integer, iRefID, "@ViolationID", ParameterDirection.Input, 0))
+                        alParams.Add(BuildParam.BuildParam(OleDbType.Integer, iRefID, "@ViolationID", ParameterDirection.Input, 0))
                         If Not DT.ExecuteSPScalarObject("[GetViolationNumberFromViolationID]", CType(alParams.ToArray(GetType(OleDbParameter)), OleDbParameter()), oResult, sErrorMsg) Then
                             MsgBox(sErrorMsg, MsgBoxStyle.Exclamation, gBrandName)
                             Return ""
@@ -114,7 +114,7 @@ Partial Public Class frmAlerts
 
                         'Find the WorkOrder Name
                         Dim alParams As New ArrayList
-                        alParams.Add(BuildParam(OleDbType.Integer, iRefID, "@ProblemID", ParameterDirection.Input, 0))
+                        alParams.Add(BuildParam.BuildParam(OleDbType.Integer, iRefID, "@ProblemID", ParameterDirection.Input, 0))
                         If Not DT.ExecuteSPScalarObject("[GetWorkOrderNumberFromProblemID]", CType(alParams.ToArray(GetType(OleDbParameter)), OleDbParameter()), oResult, sErrorMsg) Then
                             MsgBox(sErrorMsg, MsgBoxStyle.Exclamation, gBrandName)
                             Return ""
@@ -134,7 +134,7 @@ Partial Public Class frmAlerts
 
                         'Find the Account Name
                         Dim alParams As New ArrayList
-                        alParams.Add(BuildParam(OleDbType.Integer, iRefID, "@UnitAccountID", ParameterDirection.Input, 0))
+                        alParams.Add(BuildParam.BuildParam(OleDbType.Integer, iRefID, "@UnitAccountID", ParameterDirection.Input, 0))
                         If Not DT.ExecuteSPScalarObject("[GetAccountNumberFromUnitAccountID]", CType(alParams.ToArray(GetType(OleDbParameter)), OleDbParameter()), oResult, sErrorMsg) Then
                             MsgBox(sErrorMsg, MsgBoxStyle.Exclamation, gBrandName)
                             Return ""
@@ -154,7 +154,7 @@ Partial Public Class frmAlerts
 
                         'Find the Vendor Name
                         Dim alParams As New ArrayList
-                        alParams.Add(BuildParam(OleDbType.Integer, iRefID, "@VendorID", ParameterDirection.Input, 0))
+                        alParams.Add(BuildParam.BuildParam(OleDbType.Integer, iRefID, "@VendorID", ParameterDirection.Input, 0))
                         If Not DT.ExecuteSPScalarObject("[GetCompanyNameFromVendorID]", CType(alParams.ToArray(GetType(OleDbParameter)), OleDbParameter()), oResult, sErrorMsg) Then
                             MsgBox(sErrorMsg, MsgBoxStyle.Exclamation, gBrandName)
                             Return ""
@@ -174,7 +174,7 @@ Partial Public Class frmAlerts
 
                         'Find the Invoice Number
                         Dim alParams As New ArrayList
-                        alParams.Add(BuildParam(OleDbType.Integer, iRefID, "@InvoiceID", ParameterDirection.Input, 0))
+                        alParams.Add(BuildParam.BuildParam(OleDbType.Integer, iRefID, "@InvoiceID", ParameterDirection.Input, 0))
                         If Not DT.ExecuteSPScalarObject("[GetInvoiceNumberFromInvoiceID]", CType(alParams.ToArray(GetType(OleDbParameter)), OleDbParameter()), oResult, sErrorMsg) Then
                             MsgBox(sErrorMsg, MsgBoxStyle.Exclamation, gBrandName)
                             Return ""
@@ -193,7 +193,7 @@ Partial Public Class frmAlerts
                         Dim sContactName As String = ""
 
                         Dim alParams As New ArrayList
-                        alParams.Add(BuildParam(OleDbType.Integer, iRefID, "@ClientContactID", ParameterDirection.Input, 0))
+                        alParams.Add(BuildParam.BuildParam(OleDbType.Integer, iRefID, "@ClientContactID", ParameterDirection.Input, 0))
                         If Not DT.ExecuteSPScalarObject("[GetClientContactNameFromClientContactID]", CType(alParams.ToArray(GetType(OleDbParameter)), OleDbParameter()), oResult, sErrorMsg) Then
                             MsgBox(sErrorMsg, MsgBoxStyle.Exclamation, gBrandName)
                             Return ""
@@ -215,7 +215,7 @@ Partial Public Class frmAlerts
 
                         'Find the Delinquency's Account Name
                         Dim alParams As New ArrayList
-                        alParams.Add(BuildParam(OleDbType.Integer, iRefID, "@DelinquencyID", ParameterDirection.Input, 0))
+                        alParams.Add(BuildParam.BuildParam(OleDbType.Integer, iRefID, "@DelinquencyID", ParameterDirection.Input, 0))
                         If Not DT.ExecuteSPScalarObject("[GetAccountNumberFromDelinquencyID]", CType(alParams.ToArray(GetType(OleDbParameter)), OleDbParameter()), oResult, sErrorMsg) Then
                             MsgBox(sErrorMsg, MsgBoxStyle.Exclamation, gBrandName)
                             Return ""
@@ -232,7 +232,7 @@ Partial Public Class frmAlerts
                     Case 53 ' Architectural
                         Dim rContactCount As New DataSet
                         Dim alParams As New ArrayList
-                        alParams.Add(BuildParam(OleDbType.Integer, iRefID, "@ArchitecturalID", ParameterDirection.Input, 0))
+                        alParams.Add(BuildParam.BuildParam(OleDbType.Integer, iRefID, "@ArchitecturalID", ParameterDirection.Input, 0))
                         If Not DT.ExecuteSPFill("[GetArchitecturalInfoForAlertNotifications]", CType(alParams.ToArray(GetType(OleDbParameter)), OleDbParameter()), "Address", rContactCount, sErrorMsg) Then
                             MsgBox(sErrorMsg, MsgBoxStyle.Exclamation, gBrandName)
                             Return ""
@@ -311,8 +311,8 @@ Partial Public Class frmAlerts
                 ' user's RefID are the only inputs to the update.
                 Dim oAlert As Alert = CType(row.Tag, Alert)
                 Dim alParams As New ArrayList
-                alParams.Add(BuildParam(OleDbType.Integer, oAlert.AlertID, "@AlertID", ParameterDirection.Input, 0))
-                alParams.Add(BuildParam(OleDbType.Integer, gUsr.RefID, "@UserID", ParameterDirection.Input, 0))
+                alParams.Add(BuildParam.BuildParam(OleDbType.Integer, oAlert.AlertID, "@AlertID", ParameterDirection.Input, 0))
+                alParams.Add(BuildParam.BuildParam(OleDbType.Integer, gUsr.RefID, "@UserID", ParameterDirection.Input, 0))
                 If Not DT.ExecuteSP("[SetAlertLinkHandled]", DirectCast(alParams.ToArray(GetType(OleDbParameter)), OleDbParameter()), sErr) Then
                     errList.Add(sErr)
                 Else

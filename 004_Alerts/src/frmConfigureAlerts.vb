@@ -61,7 +61,7 @@ Public Class frmConfigureAlerts
                     ' Cell values follow column order: the Selected checkbox first, then the alert
                     ' name.
                     row.CreateCells(dgStaticAlerts,
-                        selectedStaticAlert.Enabled, selectedStaticAlert.ToString
+                        New Object() {selectedStaticAlert.Enabled, selectedStaticAlert.ToString}
                         )
                     ' The Tag is read back in dgStaticAlerts_CellValueChanged to save the toggled
                     ' state.

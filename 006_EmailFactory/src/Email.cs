@@ -125,7 +125,13 @@ namespace EmailFactory
                 Delinquency,
                 Statement,
                 Architectural,
-                EscrowDocuments
+                EscrowDocuments,
+                // Names the printing files (074) use.
+                Letter,
+                System,
+                ComplianceLetter = Compliance,
+                WorkOrder = Maintenance,
+                Escrows = EscrowDocuments
             }
             EmailSettingTypes mType;
             public EmailSettingTypes Type 

@@ -121,13 +121,13 @@ Public Class APTransaction
         ' cash/AP GL posting settings, which shape the payment descriptions.
         Key = "EXEC [GetClientCashAPGLPostSetting] " & xNullFunctions.iNull(mInvoice.ClientID)
 
-        lDT.SelectScalarString(Key, strSettingsString)
+        lDT.SelectScalarString(Key, strSettingsString, "")
         mAPGLSetting = New Common_Objects.CashAPGLPostSettings(strSettingsString)
 
         Key = "SELECT APAppendLongDesc FROM MgmtCoSettings"
 
         ' This setting is read through Common_Objects.Globals.DT, not lDT.
-        Common_Objects.Globals.DT.SelectScalarObject(Key, mAppendLonDesc, "b")
+        Common_Objects.Globals.DT.SelectScalarObject(Key, mAppendLonDesc, "b", "")
 
         _logger = LogService.GetLogger(Me.GetType())
 
@@ -148,12 +148,12 @@ Public Class APTransaction
         ' pmt must not be Nothing, since its ClientID is read here.
         Key = "EXEC [GetClientCashAPGLPostSetting] " & xNullFunctions.iNull(mPayment.ClientID)
 
-        lDT.SelectScalarString(Key, strSettingsString)
+        lDT.SelectScalarString(Key, strSettingsString, "")
         mAPGLSetting = New Common_Objects.CashAPGLPostSettings(strSettingsString)
 
         Key = "SELECT APAppendLongDesc FROM MgmtCoSettings"
 
-        Common_Objects.Globals.DT.SelectScalarObject(Key, mAppendLonDesc, "b")
+        Common_Objects.Globals.DT.SelectScalarObject(Key, mAppendLonDesc, "b", "")
 
         _logger = LogService.GetLogger(Me.GetType())
 

@@ -163,7 +163,7 @@ Partial Public Class AccountPaymentCollection
             ' Recomputed on every read, and an empty list gives 0. Each item must be a
             ' PaymentItem, or the loop's cast throws InvalidCastException.
             For Each pi As PaymentItem In mPaymentItems
-                mAmount += pi.Amount
+                mAmount += pi.Amount(True)
             Next
             Return mAmount
         End Get
@@ -216,6 +216,11 @@ Partial Public Class AccountPaymentCollection
             lTimer.Stop()
             LoggingService.MethodTimeLogger.Log(Reflection.MethodInfo.GetCurrentMethod(), lTimer.ElapsedMilliseconds, "AP.Classes")
         End Try
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Dispose(True)
+        GC.SuppressFinalize(Me)
     End Sub
 
 #End Region

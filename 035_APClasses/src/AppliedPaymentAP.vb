@@ -103,6 +103,11 @@ Partial Public Class AppliedPaymentAP
     Me.disposedValue = True
   End Sub
 
+  Public Sub Dispose() Implements IDisposable.Dispose
+    Dispose(True)
+    GC.SuppressFinalize(Me)
+  End Sub
+
 #End Region
 
 End Class

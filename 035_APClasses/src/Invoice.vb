@@ -144,7 +144,7 @@ Public Class Invoice
     Public Property BoardApprovalOverride As ApprovalOverride
         Get
             For Each a As ApprovalOverride In ApprovalOverrides
-                If a.OverrideType = Enums.ApproverTypes.Board Then Return a
+                If a.OverrideType = ApprovalOverride.OverrideTypes.Board Then Return a
             Next
         End Get
         Set(value As ApprovalOverride)
@@ -975,7 +975,7 @@ Public Class Invoice
             mApprovalOverrides = New ArrayList
             If mInvoiceID > 0 Then
                 Dim ds As New DataSet
-                If Globals.DT.SelectFill("EXEC [LoadApprovalOverrides]" & xNullFunctions.iNull(mInvoiceID, 1), "AO", ds) = False Then Exit Sub
+                If Globals.DT.SelectFill("EXEC [LoadApprovalOverrides]" & xNullFunctions.iNull(mInvoiceID, 1), "AO", ds, "") = False Then Exit Sub
                 For Each drTmp As DataRow In ds.Tables("AO").Rows
                     mApprovalOverrides.Add(New ApprovalOverride(drTmp, Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, mUserID))
                 Next
@@ -1322,7 +1322,7 @@ Public Class Invoice
                 '---SAVE A LOG ACTION
                 WAIns = New WorkFlowAction(WorkFlowItemTypes.ApprovalItem, li.InvoiceID, WorkFlowActionTypes.Note,
                                            nowDate, 0, mUserID,
-                                           "Auto:Invoice line item was deleted (Desc:  " & li.Description & ", Amount:  " & FormatCurrency(li.Amount, , , , ) & ")", , li.LineItemID)
+                                           "Auto:Invoice line item was deleted (Desc:  " & li.Description & ", Amount:  " & FormatCurrency(li.Amount, , , , ) & ")", 0, li.LineItemID)
                 ' The log entry uses the deleted line's ID.
                 WAIns.Save(Globals.DT, eMsg)
 
@@ -1409,7 +1409,7 @@ Public Class Invoice
                         WAIns.ItemID = mInvoiceID
                     Else
                         WAIns = New WorkFlowAction(WorkFlowItemTypes.ApprovalItem, mInvoiceID, CType(mNewWorkFlowActions(I), WorkFlowActionTypes), nowDate, 0, mUserID,
-                               Functions.GetTextForWorkFlowAction(CType(mNewWorkFlowActions(I), WorkFlowActionTypes), ""), , )
+                               Functions.GetTextForWorkFlowAction(CType(mNewWorkFlowActions(I), WorkFlowActionTypes), ""), 0, 0)
                     End If
                     If WAIns IsNot Nothing Then
                         ' The user's comment is appended only to the action types listed in
@@ -1427,7 +1427,7 @@ Public Class Invoice
                 ' payment type's enum name and number, for example "'<name> [<number>]'". For
                 ' a value that is not defined in PaymentTypes, the name part is empty.
                 WAIns = New WorkFlowAction(WorkFlowItemTypes.ApprovalItem, mInvoiceID, WorkFlowActionTypes.Modified,
-                                           nowDate, 0, mUserID, Functions.GetTextForWorkFlowAction(WorkFlowActionTypes.Modified, "'" & [Enum].GetName(GetType(PaymentTypes), mPaymentType) & " [" & mPaymentType & "]'"), , )
+                                           nowDate, 0, mUserID, Functions.GetTextForWorkFlowAction(WorkFlowActionTypes.Modified, "'" & [Enum].GetName(GetType(PaymentTypes), mPaymentType) & " [" & mPaymentType & "]'"), 0, 0)
                 WAIns.Save(Globals.DT, eMsg)
             Catch ex As Exception
             End Try

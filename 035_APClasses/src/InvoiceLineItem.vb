@@ -570,6 +570,11 @@ Partial Public Class InvoiceLineItem
         End Try
     End Sub
 
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Dispose(True)
+        GC.SuppressFinalize(Me)
+    End Sub
+
 #End Region
 
 End Class

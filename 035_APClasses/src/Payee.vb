@@ -189,4 +189,9 @@ Partial Public Class Payee
         End Using
     End Sub
 
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Dispose(True)
+        GC.SuppressFinalize(Me)
+    End Sub
+
 End Class

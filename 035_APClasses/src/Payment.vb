@@ -688,7 +688,7 @@ Partial Public Class Payment
     Dim sw = Stopwatch.StartNew()
     Try
       Dim SQL As String = ""
-      SQL = "EXEC DeleteObject " & Common_Objects.Enums.ObjectTypes.AppliedPayment & ", " &
+      SQL = "EXEC DeleteObject " & Enums.ObjectTypes.AppliedPayment & ", " &
             iNull(mPaymentID, 1, True) & ", " & iNull(mUserID, 1, True)
       ' The command result is not checked. True is returned even on failure, with any error text
       ' left in eMsg.
@@ -1088,6 +1088,11 @@ Partial Public Class Payment
       sw.Stop()
       MethodTimeLogger.Log(GetType(Payment).GetMethod("Dispose", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Boolean)}, Nothing), sw.ElapsedMilliseconds, "AP.Payments")
     End Try
+  End Sub
+
+  Public Sub Dispose() Implements IDisposable.Dispose
+    Dispose(True)
+    GC.SuppressFinalize(Me)
   End Sub
 
 #End Region

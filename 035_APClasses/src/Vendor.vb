@@ -1065,7 +1065,7 @@ Public Class Vendor
             ds = New DataSet
 
             sql = "EXEC LoadMailingMatrix " & _
-                AlmeVo.xNullFunctions.iNull(MailingMatrixItem.UserTypes.Vendors, 1, True) & ", " & _
+                AlmeVo.xNullFunctions.iNull(Enums.UserTypes.Vendor, 1, True) & ", " & _
                 AlmeVo.xNullFunctions.iNull(mVendorID, 1, True)
 
             lDT.SelectFill(sql, "MM", ds, eMsg)

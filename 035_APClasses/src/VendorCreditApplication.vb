@@ -223,6 +223,11 @@ Partial Public Class VendorCreditApplication
 		End Try
 	End Sub
 
+	Public Sub Dispose() Implements IDisposable.Dispose
+		Dispose(True)
+		GC.SuppressFinalize(Me)
+	End Sub
+
 #Region " IDisposable Support "
 	Private disposedValue As Boolean
 

@@ -198,7 +198,7 @@ Partial Public Class VendorNoteXXX
             Return False
         End If
         'Check for reminder
-        If Reminder And ReminderDate > dNull() Then
+        If Reminder And ReminderDate > dNull(Nothing) Then
             ' A reminder is created only when Reminder is set and the date is later than the
             ' no-argument dNull() value.
             If Not CreateReminder(ReminderDate, eMsg) Then
@@ -241,7 +241,7 @@ Partial Public Class VendorNoteXXX
     Private Function CreateReminder(ByVal rDate As Date, ByRef erMsg As String) As Boolean
 
         Try
-            EventFactory.Factory.RaiseNewReminderAlert(Enums.ObjectTypes.Vendors, VendorID, , rDate, NoteID)
+            EventFactory.Factory.RaiseNewReminderAlert(Enums.ObjectTypes.Vendors, VendorID, "", rDate, NoteID)
         Catch ex As Exception
             erMsg = ex.Message
             Return False
@@ -279,6 +279,11 @@ Partial Public Class VendorNoteXXX
         End If
         ' This is set even when disposing is False, so later calls do nothing.
         disposedValue = True
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Dispose(True)
+        GC.SuppressFinalize(Me)
     End Sub
 
 End Class

@@ -44,6 +44,21 @@ namespace LoggingService
             _watch = Stopwatch.StartNew();
         }
 
+        /// <summary>The same for a method found by reflection, as a KPI frame or not, with its parameter values.</summary>
+        public MethodTimeLogger(MethodBase method, string appString, bool kpi, params object[] parameterValues)
+        {
+            _method = method;
+            _area = appString ?? "";
+            if (_method != null) Enter(_method, _area, parameterValues ?? new object[0], kpi);
+            _watch = Stopwatch.StartNew();
+        }
+
+        /// <summary>Opens the method's frame for a Using block: Log(method, area) ... End Using.</summary>
+        public static MethodTimeLogger Log(MethodBase method, string functionalArea)
+        {
+            return new MethodTimeLogger(method, functionalArea);
+        }
+
         /// <summary>Writes the calling method's parameters as a debug line; opens no frame.</summary>
         public static void Enter(string parameters)
         {

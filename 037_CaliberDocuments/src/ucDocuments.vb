@@ -194,6 +194,79 @@ Public Class ucDocuments
     Private Sub bwLoad_ProgressChanged(sender As System.Object, e As System.ComponentModel.ProgressChangedEventArgs) Handles bwLoad.ProgressChanged
     End Sub
 
+    ''' <summary>
+    ''' Runs on the worker: reads the documents filed under the object handed to RunWorkerAsync,
+    ''' gives them to that object's Documents (so the object's Save writes what is changed here) and
+    ''' adds a row for each. With Show Web Documents checked only the documents shown on the web are
+    ''' listed. A cancelled load stops adding rows. The object goes on to RunWorkerCompleted.
+    ''' </summary>
+    Private Sub bwLoad_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs) Handles bwLoad.DoWork
+        Dim obj As Object = e.Argument
+        e.Result = obj
+        Dim itemType As ObjectTypes
+        Dim itemID As Integer
+        Try
+            If mDT IsNot Nothing AndAlso GetDocumentItem(obj, itemType, itemID) AndAlso itemID > 0 Then
+                Dim docs As List(Of Document) = CommonFunctions.GetDocuments(itemID, itemType, mDT)
+                Dim held As IList = TryCast(obj.Documents, IList)
+                If held IsNot Nothing Then
+                    held.Clear()
+                    For Each doc As Document In docs
+                        held.Add(doc)
+                    Next
+                End If
+                For Each doc As Document In docs
+                    If CType(sender, System.ComponentModel.BackgroundWorker).CancellationPending Then Exit For
+                    If tsbShowWebDocs.Checked AndAlso Not doc.DisplayOnWeb Then Continue For
+                    Dim dgr As New DJDataGridViewRow
+                    dgr.Tag = doc
+                    CreateDGRow_THREADSAFE(dgDocs, dgr, New Object() {doc.DocTitle, doc.DocType, doc.DocSize, IIf(doc.UploadDate <= dNull(Nothing), "<not uploaded yet>", doc.UploadDate), doc.AddedBy, doc.DisplayOnWeb})
+                Next
+            End If
+        Finally
+            mDocumentLoadRan = True
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The item type and ID that documents of this object are filed under; False for an object the
+    ''' control does not know.
+    ''' </summary>
+    Private Function GetDocumentItem(ByVal obj As Object, ByRef itemType As ObjectTypes, ByRef itemID As Integer) As Boolean
+        If TypeOf obj Is Common_Objects.Client Then
+            itemType = ObjectTypes.Client : itemID = CType(obj, Common_Objects.Client).ClientID
+        ElseIf TypeOf obj Is Common_Objects.Unit Then
+            itemType = ObjectTypes.Unit : itemID = CType(obj, Common_Objects.Unit).UnitID
+        ElseIf TypeOf obj Is Common_Objects.UnitAccount Then
+            itemType = ObjectTypes.UnitAccount : itemID = CType(obj, Common_Objects.UnitAccount).ID
+        ElseIf TypeOf obj Is ClientContact Then
+            itemType = ObjectTypes.ClientContact : itemID = CType(obj, ClientContact).ClientContactID
+        ElseIf TypeOf obj Is Common_Objects.Inspection Then
+            itemType = ObjectTypes.Inspection : itemID = CType(obj, Common_Objects.Inspection).InspectionID
+        ElseIf TypeOf obj Is APClasses.Invoice Then
+            itemType = ObjectTypes.Invoice : itemID = CType(obj, APClasses.Invoice).InvoiceID
+        ElseIf TypeOf obj Is APClasses.Vendor Then
+            itemType = ObjectTypes.Vendor : itemID = CType(obj, APClasses.Vendor).VendorID
+        Else
+            Return False
+        End If
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Files a new document under the object the control shows and adds it to that object's
+    ''' Documents, so the object's Save writes it.
+    ''' </summary>
+    Private Sub SetDocProperties(ByVal doc As Document)
+        Dim itemType As ObjectTypes
+        Dim itemID As Integer
+        If Not GetDocumentItem(srcObject, itemType, itemID) Then Exit Sub
+        doc.ItemType = itemType
+        doc.ItemID = itemID
+        Dim held As IList = TryCast(srcObject.Documents, IList)
+        If held IsNot Nothing AndAlso Not held.Contains(doc) Then held.Add(doc)
+    End Sub
+
     Private Sub bwLoad_RunWorkerCompleted(sender As System.Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwLoad.RunWorkerCompleted
         Dim obj As Object = e.Result
         ' colWeb is hidden first, then shown for a Client whose MainModule is not CaliberFHA.
@@ -625,7 +698,7 @@ Public Class ucDocuments
                     doc.State = ObjectStates.Add
                     SetDocProperties(doc)
                     lv.Tag = doc
-                    lv.CreateCells(dgDocs, doc.DocTitle, doc.DocType, "", IIf(doc.UploadDate <= dNull(), "<not uploaded yet>", doc.UploadDate), doc.AddedBy)
+                    lv.CreateCells(dgDocs, New Object() {doc.DocTitle, doc.DocType, "", IIf(doc.UploadDate <= dNull(Nothing), "<not uploaded yet>", doc.UploadDate), doc.AddedBy})
                     dgDocs.Rows.Add(lv)
                     ' ForceSave takes the document ByRef. A handler that replaces it changes what
                     ' DocumentAdded receives, while lv.Tag still holds the original object.
@@ -669,7 +742,7 @@ Public Class ucDocuments
                     doc.State = ObjectStates.Add
                     SetDocProperties(doc)
                     lv.Tag = doc
-                    lv.CreateCells(dgDocs, doc.DocTitle, doc.DocType, "", IIf(doc.UploadDate <= dNull(), "<not uploaded yet>", doc.UploadDate), doc.AddedBy)
+                    lv.CreateCells(dgDocs, New Object() {doc.DocTitle, doc.DocType, "", IIf(doc.UploadDate <= dNull(Nothing), "<not uploaded yet>", doc.UploadDate), doc.AddedBy})
                     dgDocs.Rows.Add(lv)
                     If bAlwaysForceSave Then
                         RaiseEvent ForceSave(doc)
@@ -965,7 +1038,7 @@ Public Class ucDocuments
                     doc.State = ObjectStates.Add
                     SetDocProperties(doc)
                     lv.Tag = doc
-                    lv.CreateCells(dgDocs, doc.DocTitle, doc.DocType, "", IIf(doc.UploadDate <= dNull(), "<not uploaded yet>", doc.UploadDate), doc.AddedBy)
+                    lv.CreateCells(dgDocs, New Object() {doc.DocTitle, doc.DocType, "", IIf(doc.UploadDate <= dNull(Nothing), "<not uploaded yet>", doc.UploadDate), doc.AddedBy})
                     dgDocs.Rows.Add(lv)
                     If bAlwaysForceSave Then
                         RaiseEvent ForceSave(doc)

@@ -129,6 +129,16 @@ Public Class Enums
         Upload_Document = 3
         Board_Approval = 4
         PlaceHolderStep = 5
+        ' The architectural parts name the same step types in other spellings.
+        SendLetter = Send_Letter
+        SendDocument = Send_Document
+        AssessFee = Charge_Fee
+        assess_fee = Charge_Fee
+        SubmitDocument = Upload_Document
+        homeowner_documents = Upload_Document
+        BoardApproval = Board_Approval
+        Checklist = PlaceHolderStep
+        Action = PlaceHolderStep
     End Enum
 
     Public Enum AccountRequestStatuses
@@ -145,6 +155,13 @@ Public Class Enums
         Review = 3
         NewEntry = 4
         AP = 5 ' an alert raised by the AP module
+        ' The names the alert files (004_Alerts) use.
+        NewRequest = NewEntry
+        IPCreate = 6
+        IPCancel = 7
+        PickUp = 8
+        PickUpCancel = 9
+        RISK = 10
     End Enum
 
     Public Enum AddressTypes
@@ -288,6 +305,224 @@ Public Class Enums
         ''' </summary>
         ArchitecturalRevisionRequested = 101
         ViolationAttachmentAdded = 102
+        ' The names the alert files (004_Alerts) use: those that name a member above are joined to it,
+        ' the others are alert types of their own (from 200 on). enmEventTypes (004's project import) names this enum.
+        AccountBalanceThreshold = 200
+        AccountHistory = 201
+        AccountRejectedCCLowBalance = 202
+        AccountRejectedDebitLowBalance = 203
+        AccountRejectedMissedACH = 204
+        AccountRejectedNG = 205
+        AccountRejectedPastDue = 206
+        AccountRejectedUR = 207
+        AccountsPayable = 208
+        AccountsReceivable = 209
+        AccountVoidCheckMissing = 210
+        AccountWarningCCPastDue = 211
+        AccountWarningCreditScore = 212
+        AccountWarningDrawDate = 213
+        AccountWarningDSL = 214
+        AccountWarningLowBalance = 215
+        AccountWarningPastDebit = 216
+        AccountWarningRecentTradeline = 217
+        AddARReturnedItemEvent = 218
+        AddInvoiceEvent = 219
+        AddNoteEvent = 220
+        AddressNotValidated = 221
+        ADHOC = 222
+        AdjustmentPtMaxExceeded = 223
+        AdminFeeIssue = 224
+        AgingReport = 225
+        AlertEmailError = 226
+        ARCreatedReversed = 227
+        BankNotSupported = 228
+        BilltobePaid = 229
+        BilltobeReviewed = 230
+        Calendar_AdjustEnd2WkPrev = 231
+        Calendar_AdjustEndDay = 232
+        Calendar_AdjustEndPrevWK = 233
+        Calendar_FollowUp = 234
+        Calendar_InvoiceDue = 235
+        Calendar_PEndDay = 236
+        Calendar_PEndDay2WkPrev = 237
+        Calendar_PEndDayPrevWK = 238
+        Calendar_ReminderOn = 239
+        Calendar_StipEnd = 240
+        CalendarEntryRequestAcceptDecline = 241
+        CalendarEntryRequestAccepted = 242
+        CalendarEntryRequestCancelApprove = 243
+        CalendarEntryRequestCancelApproved = 244
+        CalendarEntryRequestCancelDecline = 245
+        CalendarEntryRequestCancelDenied = 246
+        CalendarEntryRequestCanceled = 247
+        CalendarEntryRequestDenied = 248
+        CalendarEntryRequestGRANT = 249
+        CalendarEntryRequestNew = 250
+        CalendarEntryRequestRevoke = 251
+        CalendarGeneralReminder = 252
+        CaseNoLongerProductive = 253
+        ChangeOfPayFound = 254
+        CheckHolds = 255
+        CheckICF_PBCForDoctorOnDateRange = 256
+        CheckIPForCancelRefund = 257
+        CheckLessThanBalanceThreshold = 258
+        CheckPriorsCurrentDoctorOnCompletedIP = 259
+        CheckPriorsExistForDoctorOnCompletedIP = 260
+        CheckPriorsExistForDoctorOnScheduledIP = 261
+        CheckRisksExistForDoctorOnDateRange = 262
+        ClientTurnaroundTime = 263
+        COLLECTIONCOMMENT = 264
+        CommonMessageEvent = 265
+        CreateEntryRequestEvent = 266
+        CreditaCollections = 267
+        CreditCardExpiredOrExpiring = 268
+        DailyCommonMessageSummary = 269
+        DeleteInvoiceEvent = 270
+        DoNotCollectAccount = 271
+        EditInvoiceEvent = 272
+        EditNoteEvent = 273
+        EntryRequestApprovedEvent = 274
+        EntryRequestBatchDeletedEvent = 275
+        EntryRequestDeniedEvent = 276
+        EntryRequestOverridenEvent = 277
+        Failure_To_Refile = 278
+        FieldInspectionRequest = 279
+        FilesMissing = 280
+        FinanceInDispute = 281
+        GeneralNotice = 282
+        GPSRestored = 283
+        ImportNoFilesReceived = 284
+        InvoiceApprovedEvent = 285
+        InvoiceDueTodayEvent = 286
+        InvoiceOverdueEvent = 287
+        InvoicePaidEvent = 288
+        InvoicePastThisMonthEvent = 289
+        InvoicePendingPartialEvent = 290
+        InvoicestobeBilled = 291
+        InvoicestobeReviewed = 292
+        IPCancelReversalNoReversalFound = 293
+        IPCreateRefundNoPaymentFound = 294
+        KYCDocumentAuthentication = 295
+        LockboxCutoffEvent = 296
+        LockboxImportError = 297
+        LockboxNoMatchWithSuggestions = 298
+        MapNotSent = 299
+        NightlyClearingEvent = 300
+        NoAuthorization_CoveredFinalOffense = 301
+        NoAuthorization_CoveredFirstOffense = 302
+        NoAuthorization_CoveredSecondOffense = 303
+        None = 304
+        Not_Featured = 305
+        Note_Added = 306
+        NoteAdded = 307
+        NoteChangeSupervisor = 308
+        NotificationForNoteInsertsOnX = 309
+        NotificationForNoteInsertsWithOverridesForClientID = 310
+        NotPreAuthed = 311
+        NSFNotification = 312
+        OfficerServicingDue = 313
+        OldBills = 314
+        OldInvoices = 315
+        OrderingPhysicianChanged = 316
+        Overcharge = 317
+        OverdueBills = 318
+        OverdueInvoices = 319
+        PastCreateDate = 320
+        PaymentsExceedLimit = 321
+        PharmacyFeesOvercharged = 322
+        PharmacyFeesUnderpaid = 323
+        PickupCancelReversedRefund = 324
+        PickupReversedRefund = 325
+        ProjectedCollected = 326
+        ProjectedPayments = 327
+        ProjectedRevenue = 328
+        PROPERTY_PROFILE_LINK = 329
+        ProviderNotesEntered = 330
+        ReconciliationEvent = 331
+        Refund_Reversal_DuplicatePayment = 332
+        Refund_Reversal_NoPaymentFound = 333
+        Refund_Reversal_PaymentNotCompleted = 334
+        Refund_Reversal_SingleEmployeeMultiPayment = 335
+        Refund_Reversal_VerificationStatusUnknown = 336
+        RefundReversalNotification = 337
+        RegistrationRemind = 338
+        ReplyToNote = 339
+        Report = 340
+        ResidenceBusinessStable = 341
+        RiskReversedRefund = 342
+        SendRemittance = 343
+        SendRemittanceException = 344
+        StandAlone = 345
+        StartDateChanged = 346
+        StartDateSet = 347
+        StatementCountMismatch = 348
+        Underpayment = 349
+        UntestedDeniedClaim_FinalOffense = 350
+        UntestedDeniedClaim_FirstOffense = 351
+        UntestedDeniedClaim_SecondOffense = 352
+        UpcomingFTPReport = 353
+        APAdHoc = 354
+        ARAdHoc = 355
+        CalendarArchitecturalReview = 356
+        Calendar_ViolationFinalScheduleAppointment = 357
+        Calendar_ViolationFinalWalkDate = 358
+        Calendar_ViolationHearing = 359
+        Calendar_ViolationInitialScheduleAppointment = 360
+        Calendar_ViolationInitialWalkDate = 361
+        DocumentApprovedAlert = 362
+        DocumentRejectedAlert = 363
+        OpenUnit = 364
+        TicketAdHoc = 365
+        UploadPADs = 366
+        VendorAdHoc = 367
+        AchCreated = ACHFileGenerated
+        AchPosted = ACHFilePosted
+        AchRolledBack = ACHFileRolledBack
+        AutoLockboxFailure = AutoBankInt_Lockbox_Failure
+        AutoLockboxNotFound = AutoBankInt_Lockbox_NoRecords
+        AutoLockboxRecordAmountZero = AutoBankInt_Lockbox_ZeroAmount
+        AutoLockboxRecordMismatch = AutoBankInt_Lockbox_Mismatch
+        AutoLockboxRecordMissingLockboxCode = AutoBankInt_Lockbox_MissingLockboxCode
+        AutoLockboxSuccess = AutoBankInt_Lockbox_Success
+        BankAccntReconciled = BankAccountReconciliation
+        BankAccntReconicileReversed = BankAccountReconciliationReversed
+        BankAcntThreshold = AccountBalanceThreshold
+        BankStatementsAvailable = AutoBankInt_Statements_Available
+        ClientContactTermExpiration = ClientContactExpiration
+        ContactTermExpired = ClientContactExpiration
+        EscrowDocPending = NewOwnerRequest
+        EscrowDocumentsRequested = EscrowDocsRequested
+        GeneralMessage = MessageToUser
+        InvoiceManagerApproved = InvoiceMGRApproved
+        InvoicePostedToAP = InvoiceAPPosted
+        InvoicePostedToClosedPeriod = InvoicePostedClosedPeriod
+        InvoiceReadyForPayment = InvoiceReadyToPay
+        ManagementCompArchitectural = ManagementCompanyArchitectural
+        NewEntryRequested = NewEntryRequest
+        NotePosted = Note
+        PaymentGatewayAddPropertyFailed = PaymentGateway_AddPropertyFailed
+        PaymentGatewayAddPropertySuccessful = PaymentGateway_AddPropertySuccessful
+        PaymentGatewayRemovedProperty = PaymentGateway_RemoveProperty
+        PaymentGatewayTransactionPosted = PaymentGateway_TransactionPosted
+        PaymentGatewayTransactionRejected = PaymentGateway_TransactionRejected
+        PaymentGatewayTransactionSettled = PaymentGateway_TransactionSettled
+        RefundRequested = RefundRequest
+        ReturnedItemReport = NSFReported_AR
+        ReviewRequested = ReviewRequest
+        AR_ITEM_RETURNED = NSFReported_AR
+        AutoLockbox_Failed = AutoBankInt_Lockbox_Failure
+        AutoLockbox_MisMatch = AutoBankInt_Lockbox_Mismatch
+        AutoLockbox_MissingLockboxCode = AutoBankInt_Lockbox_MissingLockboxCode
+        AutoLockbox_ZeroAmount = AutoBankInt_Lockbox_ZeroAmount
+        ChangeofOwner = NewOwnerRequest
+        ClientContact = ClientContactExpiration
+        RemovePaymentGatewayProperty = PaymentGateway_RemoveProperty
+        Tickler_ARReturnedItem = NSFReported_AR
+        ' Names the AP classes (035, 073) use that no member above stands for.
+        NewInvoice = InvoiceCreated
+        ReadyToPayInvoice = InvoiceReadyToPay
+        VoidInvoice = InvoiceVoided
+        PostBillInGL = InvoiceAPPosted
     End Enum
 
     Public Enum AlertGatewayTypes
@@ -298,6 +533,9 @@ Public Class Enums
         ''' Both is 3, the sum of Email (1) and Phone (2).
         ''' </summary>
         Both = 3
+        ' The names the alert files (004_Alerts) use.
+        Smtp = Email
+        PhoneEmail = Both
     End Enum
 
     Public Enum AlertHistoryFilters
@@ -321,6 +559,12 @@ Public Class Enums
         CreateEmailMessage = 5
         UpdateEmailMessage = 6
         EmailSettings = 7
+        ' The names the alert files (004_Alerts) use.
+        General = Generic
+        InvalidFromAddress = FromAddress
+        InvalidHost = OutgoingServer
+        InvalidReplyToAddress = ReplyToAddress
+        Message = CreateEmailMessage
     End Enum
 
     Public Enum AlertMessageTypes
@@ -342,6 +586,11 @@ Public Class Enums
         Veltalix = 10
         Avid = 11
         Hydra = 12
+        ' The names the alert files (004_Alerts) use.
+        Lockbox = LockboxProcess
+        Account = 13
+        stAccount = Account
+        MemberPayment = 14
     End Enum
 
     Public Enum AppliedPaymentSorting
@@ -518,6 +767,7 @@ Public Class Enums
         CorporateAcct
         PropertyMaxx
         ProviderInvoice ' clients that only enter provider invoices (never central disbursing)
+        CaliberFHA ' a module the document control (037) names: its clients keep no web documents
     End Enum
 
     ''' <summary>
@@ -629,6 +879,7 @@ Public Class Enums
         BinaryLog = BinaryFirstThenWebService
         RemoteFallback = BinaryFirstThenWebService
         Cloud = None
+        iSQLServer = DirectOnly
     End Enum
 
     ''' <summary>
@@ -661,6 +912,8 @@ Public Class Enums
         Large = 1
         SmallWithStub = 2
         NONE = 3
+        ' The printing files (074) name the large coupon so.
+        BIG = Large
     End Enum
 
 
@@ -723,6 +976,12 @@ Public Class Enums
         [Boolean]
         ' Names the Common_Objects files use that no member above stands for.
         cfNone
+        ' Names the printing files (074) use.
+        cbString = Text
+        cbInteger = [Integer]
+        cbDate = [Date]
+        cbTime = Time
+        cbByte = [Boolean]
     End Enum
 
     ''' <summary>
@@ -786,6 +1045,26 @@ Public Class Enums
         [Short]
         [Long]
         [Time]
+        ' Names the printing files (074) use for the same modifiers.
+        NoneSpecified = None
+        NoModifyDate = None
+        NoDateModification = None
+        NOMined_Date = None
+        ShortDate = [Short]
+        SHORT_DATE = [Short]
+        Date_Short = [Short]
+        eModifier_ShortDate = [Short]
+        DateOnly = [Short]
+        LongDate = [Long]
+        LONG_DATE = [Long]
+        Date_Long = [Long]
+        eModifier_LongDate = [Long]
+        ShortTime = [Time]
+        TimeOnly = [Time]
+        TIME_ONLY = [Time]
+        Time_Short = [Time]
+        eModifier_TimeOnly = [Time]
+        ShortDateAndTime = [Time] + 1
     End Enum
 
 
@@ -806,6 +1085,14 @@ Public Class Enums
         AllDates = All
         AllFuture = Since
         AllSpecified = Between
+        ' 072's print-job filters name the same ranges so.
+        _Undefined = All
+        NoType = All
+        SinceDate = Since
+        SpecificRange = Since
+        Specific = Between
+        DateRange = Between
+        StartEnd = Between
     End Enum
 
 
@@ -902,6 +1189,11 @@ Public Class Enums
         ''' Both is 3, the sum of Mail (1) and Email (2).
         ''' </summary>
         Both = 3
+        ' Names the printing files (074) use.
+        US_MAIL = Mail
+        PDFtoEmail = Email
+        EmailAndMail = Both
+        Brisk = 4
     End Enum
 
     ''' <summary>
@@ -932,6 +1224,11 @@ Public Class Enums
         RTF
         Word
         PDF
+        ' Names the printing files (074) use.
+        doc = Word
+        DocMergeWord = Word
+        DocMergePDF = PDF
+        DocMergeAttachWord = PDF + 1
     End Enum
 
 
@@ -1091,6 +1388,8 @@ Public Class Enums
     Public Enum InvoiceActionTypes
         Posted
         Reversed
+        ' Names the AP classes (035, 073) use that no member above stands for.
+        Add = Posted
     End Enum
 
     ''' <summary>
@@ -1210,6 +1509,8 @@ Public Class Enums
     Public Enum LogRefTypes
         Invoice = 0
         Payment = 1
+        ' Names the AP classes (035, 073) use that no member above stands for.
+        apPayment = Payment
     End Enum
 
     Public Enum MCBBillingCalcType
@@ -1367,6 +1668,12 @@ Public Class Enums
         Undefined
         TenantDueDiligence
         Loan
+        ' Other names the document control (037) gives these types.
+        None = Undefined
+        RFUnit = Unit
+        ClientContacts = ClientContact
+        APVendor = Vendor
+        APInvoice = Invoice
     End Enum
 
     ''' <summary>
@@ -1381,6 +1688,22 @@ Public Class Enums
         Modified
         Deleted
         Unknown ' a state none of the others tells
+        ' Names the AP classes (035, 073) use that no member above stands for.
+        Unchanged = NoChange
+        osStateNone = NoChange
+        Added = [New]
+        AddedNew = [New]
+        New_ = [New]
+        osStateNew = [New]
+        Edited = Modified
+        osStateDirty = Modified
+        ' Other names the document, note and architectural parts (037, 043, 062) give these states.
+        Add = [New]
+        Changed = Modified
+        Modify = Modified
+        Delete = Deleted
+        Exist = NoChange
+        Unmodified = NoChange
     End Enum
 
     ''' <summary>
@@ -1506,6 +1829,62 @@ Public Class Enums
         ' Names the Common_Objects files use that no member above stands for.
         MgmtCoContactDirListing
         MgmtCoContactOffListing
+        ' Types the document control (037) names that no member above stands for.
+        AcctNote
+        UnitNote
+        Repairs
+        HUD5Claim
+        ' The names the alert files (004_Alerts) use: those that name a member above are joined to it.
+        cClient = Client
+        cClientContact = ClientContact
+        cInvoice = Invoice
+        cUnit = Unit
+        cVendor = Vendor
+        cViolation = Violation
+        cArchitectural = Architectural
+        cMasterUnitAccount = UnitAccount
+        cProblem = AdHocProblem
+        Alert = 300
+        AlertUser = 301
+        Payee = 302
+        WorkOrder = 303
+        cUnitCharges = 304
+        ' Names the AP classes (035, 073) use that no member above stands for.
+        Notes = Note
+        Vendors = Vendor
+        otVendorInvoiceLineItemID = InvoiceLineItem
+        PropertyCompany = 305
+        PayeeRemit = PropertyCompany
+        AppliedPayment = 306
+        ' Names the printing files (074) use: those that name a member above are joined to it.
+        Unknown = None
+        Unit_Account = UnitAccount
+        Print_Template = Template
+        PrintTemplates = Template
+        Arc = Architectural
+        ArcStep = ArchitecturalStage
+        Arcitem = UnitArchitectural
+        CoverSheet = ReportCoverSheet
+        Escrow_Document_Template = EscrowDocument
+        Homeowner = Contact
+        Manager = Employee
+        Maintenance_Problem = Maintenance
+        Misc = MiscellaneousLetters
+        Photos = PicRec
+        Print = AppliedPayment + 1
+        PrintJob
+        Job
+        JobResults
+        POSTCARD
+        Newsletter
+        MaintenanceCompanyInvoicePrintLetter
+        Jgu
+        Mail_Matrix
+        NotClassified
+        OCCUPANCY
+        PROJECT
+        Plat
+        UnitContactJunction
     End Enum
 
 
@@ -1627,6 +2006,15 @@ Public Class Enums
         <Description("Avid")>
         <Custom(PAYMENT_TYPE_AP_VALUE, "1024")> Avid = -10
         FrontEndEDI = -11
+        ' Names the AP classes (035, 073) use that no member above stands for.
+        APIAchPayment = API
+        CreditMemo = CreditMemoApplied
+        ManualNewSeries = ManualCheck
+        ManualExistingSeries = -2
+        Undefined = -12
+        PostingBatchCheck = -13
+        CreditMemoSelection = -14
+        FundsTransfer = -15
     End Enum
 
     Public Enum PaymentValidationCodes
@@ -1742,6 +2130,8 @@ Public Class Enums
         Irs1096
         DepositSlip
         Irs1099Nec
+        ' Names the AP classes (035, 073) use that no member above stands for.
+        AP_CHECKS = Check
     End Enum
 
     Public Enum PrintingProviders
@@ -1752,6 +2142,9 @@ Public Class Enums
         SouthData
         HOAMailers
         BankACount
+        ' 072 names these two so.
+        OptimalOutsource = OptimalOutsourcing
+        PPP = PagePerPage
     End Enum
 
 
@@ -1992,6 +2385,8 @@ Public Class Enums
         AROldAgingByPFTCWDParams
         ' Names the Common_Objects files use that no member above stands for.
         CitySreets
+        ' The printing files (074) name the letters report so.
+        LatterSendReportByLetter = LettersReport
     End Enum
 
     Public Enum ReportsToolboxTypes
@@ -2361,6 +2756,12 @@ Public Class Enums
         Rents = 1
         OtherIncome = 2
         GrossProceeds = 3
+        ' Names the AP classes (035, 073) use that no member above stands for.
+        NEC = NonEmployee
+        Box1 = Rents
+        MISC = OtherIncome
+        ATY = GrossProceeds
+        None = -1
     End Enum
 
     Public Enum ToggleStates
@@ -2402,6 +2803,9 @@ Public Class Enums
         ' Names the Common_Objects files use that no member above stands for.
         INVOICE = 10
         Internal = 11
+        ' Names the AP classes (035, 073) use that no member above stands for.
+        MCB = 12
+        LateChargeCollection = 13
     End Enum
 
 
@@ -2435,6 +2839,9 @@ Public Class Enums
         OwnerEmployee = Contact
         Tenant = Vendor
         VendorContact = ClientContact
+        ' Names the printing files (074) use.
+        Homeowner = Contact
+        Manager = Employee
     End Enum
 
     Public Enum ViolationActionReferenceTypes
@@ -2529,11 +2936,47 @@ Public Class Enums
         VendorInsuranceOverride = 22
         ReclassExpenseItem = 23
         InvoiceSaved = 24
+        ' Names the AP classes (035, 073) use that no member above stands for.
+        Add = InvoiceCreated
+        ReceivedFlagWasSet = InvoiceReceived
+        ValidatedFlagWasSet = InvoiceValidated
+        OnHoldFlagWasSet = InvoiceOnHold
+        PostedToGLFlagWasSet = InvoicePostedToGL
+        APApprovedFlagWasSet = InvoiceAPApproved
+        ManagerApprovedFlagWasSet = InvoiceMgrApproved
+        BoardApprovedFlagWasSet = InvoiceBoardApproved
+        ReadyToPayFlagWasSet = InvoiceReadyToPay
+        RejectedFlagWasSet = InvoiceRejected
+        ReceivedFlagWasCleared = InvoiceReceivedCleared
+        ValidatedFlagWasCleared = InvoiceValidatedCleared
+        OnHoldFlagWasCleared = InvoiceOnHoldCleared
+        PostedToGLFlagWasCleared = InvoicePostedToGLCleared
+        APApprovedFlagWasCleared = InvoiceAPApprovedCleared
+        ManagerApprovedFlagWasCleared = InvoiceMgrApprovedCleared
+        BoardApprovedFlagWasCleared = InvoiceBoardApprovedCleared
+        ReadyToPayFlagWasCleared = InvoiceReadyToPayCleared
+        RejectedFlagWasCleared = InvoiceRejectedCleared
+        ValidateInvoice = InvoiceValidated
+        OnHold = InvoiceOnHold
+        APApproved = InvoiceAPApproved
+        MgrApproved = InvoiceMgrApproved
+        BoardApproved = InvoiceBoardApproved
+        ReadyToPay = InvoiceReadyToPay
+        Rejected = InvoiceRejected
+        APPosted = InvoicePostedToGL
+        APReversal = InvoicePostedToGLCleared
+        Modified = InvoiceSaved
+        Note = 25
+        RemoveCustomApprover = 26
+        CancelApprovedCheck = 27
+        DeleteCheck = 28
     End Enum
 
     Public Enum WorkFlowItemTypes
         Invoice
         InvoiceItem
+        ' Names the AP classes (035, 073) use that no member above stands for.
+        ApprovalItem = Invoice
     End Enum
 
     ''' <summary>
@@ -2559,6 +3002,13 @@ Public Class Enums
         [Decimal]
         [String]
         [Bit]
+        ' The names the alert files (004_Alerts) use.
+        uid = [Integer]
+        money = [Decimal]
+        Currency = [Decimal]
+        strings = [String]
+        None = 4
+        UserSetting = 5
     End Enum
 
 #End Region

@@ -171,7 +171,7 @@ Public Class frmEmailAlert
             "</body>" & vbCrLf &
             "</html>" & vbCrLf
 
-        Dim rpt = New Reports.frmReportViewer(s, AlmeVo.Enums.ReportTypes.kEmailAlertReport)
+        Dim rpt = New Reports.frmReportViewer(s, AlmeVo.Enums.ReportTypes.EmailAlertReport)
         rpt.Show()
     End Sub
 
@@ -199,18 +199,18 @@ Public Class frmEmailAlert
                     .NoteDate = Now
                     .RefID = GetID(dc.Tag)
                     If TypeOf dc.Tag Is CommonClasses.Contact Then
-                        .RefType = AlmeVo.Enums.ObjectTypes.kUnitAccount
-                        .Type = AlmeVo.Enums.NoteTypes.kEmailAlertSent
+                        .RefType = AlmeVo.Enums.ObjectTypes.UnitAccount
+                        .Type = AlmeVo.Enums.NoteTypes.UnitAccount
                     ElseIf TypeOf dc.Tag Is CommonClasses.ClientContact Then
                         ' A client contact with RefType 0 gets its note filed on the unit account
                         ' linked to its RefID, not on the client contact.
                         If DirectCast(dc.Tag, CommonClasses.ClientContact).RefType = 0 Then
-                            .RefType = AlmeVo.Enums.ObjectTypes.kUnitAccount
-                            .Type = AlmeVo.Enums.NoteTypes.kEmailAlertSent
+                            .RefType = AlmeVo.Enums.ObjectTypes.UnitAccount
+                            .Type = AlmeVo.Enums.NoteTypes.UnitAccount
                             .RefID = GetUnitAccountIDFromContactID(CType(dc.Tag, CommonClasses.ClientContact).RefID)
                         Else
-                            .RefType = AlmeVo.Enums.ObjectTypes.kClientContact
-                            .Type = AlmeVo.Enums.NoteTypes.kClientContactEmailAlert
+                            .RefType = AlmeVo.Enums.ObjectTypes.ClientContact
+                            .Type = AlmeVo.Enums.NoteTypes.ClientContact
                         End If
                     End If
                     ' A note is built for every checked row but saved only after a successful
@@ -287,13 +287,13 @@ Public Class frmEmailAlert
         Dim CategoryID As Integer = 0
 
         If TypeOf obj Is CommonClasses.Contact Then
-            obt = AlmeVo.Enums.ObjectTypes.kContact
-            nt = AlmeVo.Enums.NoteTypes.kEmailAlertSent
+            obt = AlmeVo.Enums.ObjectTypes.Contact
+            nt = AlmeVo.Enums.NoteTypes.UnitAccount
             Id = CType(obj, CommonClasses.Contact).ContactID
             CategoryID = FindCategoryID(nt)
         ElseIf TypeOf obj Is CommonClasses.ClientContact Then
-            obt = AlmeVo.Enums.ObjectTypes.kClientContact
-            nt = AlmeVo.Enums.NoteTypes.kClientContactEmailAlert
+            obt = AlmeVo.Enums.ObjectTypes.ClientContact
+            nt = AlmeVo.Enums.NoteTypes.ClientContact
             Id = CType(obj, CommonClasses.ClientContact).ClientID
             CategoryID = FindCategoryID(nt)
         End If
@@ -463,9 +463,9 @@ Public Class frmEmailAlert
     ''' </summary>
     Private Function LoadEmailSettings() As Boolean
         mSMTPServer = GetLocalSMTPServer()
-        mDisplayName = GetLocalEmailFromName(EmailFactory.Email.Setting.EmailSettingTypes.AuctionAgentSchedulerAlerts)
-        mReplyToAddress = GetLocalEmailReplyToAddress(EmailFactory.Email.Setting.EmailSettingTypes.AuctionAgentSchedulerAlerts)
-        txtFrom.Text = GetLocalEmailAddress(EmailFactory.Email.Setting.EmailSettingTypes.AuctionAgentSchedulerAlerts)
+        mDisplayName = GetLocalEmailFromName(EmailFactory.Email.Setting.EmailSettingTypes.Alert)
+        mReplyToAddress = GetLocalEmailReplyToAddress(EmailFactory.Email.Setting.EmailSettingTypes.Alert)
+        txtFrom.Text = GetLocalEmailAddress(EmailFactory.Email.Setting.EmailSettingTypes.Alert)
         If mSMTPServer = "" Then
             ' InputBox returns an empty string on Cancel, so cancelling leads to the message
             ' below.

@@ -183,7 +183,7 @@ Public Class frmPDFReportViewer
                         Dim EmailObj As New Email(New CaliberData.ConnectionParameters(Globals.DT.ConnectionString,
                                                     Globals.DT.URL,
                                                     Globals.DT.ConnectionType,
-                                                    SharedObjects.Globals.gUsr), EmailLibrary.Email.EmailProviders.GMail)
+                                                    SharedObjects.Globals.gUsr), EmailLibrary.Email.EmailProviders.SendGrid)
 
 
                         ' The beta setting picks the newer email form with an attachment list over
@@ -202,10 +202,10 @@ Public Class frmPDFReportViewer
                                 AttachmentPaths.Add(path)
                             End If
 
-                            With New EmailFormsLibrary.Forms.frmMain(arEmailRecipients, EmailLibrary.Email.EmailProviders.GMail, New CaliberData.ConnectionParameters(Globals.DT.ConnectionString,
+                            With New EmailFormsLibrary.Forms.frmMain(arEmailRecipients, EmailLibrary.Email.EmailProviders.SendGrid, New CaliberData.ConnectionParameters(Globals.DT.ConnectionString,
                                                     Globals.DT.URL,
                                                     Globals.DT.ConnectionType,
-                                                    SharedObjects.Globals.gUsr), EmailLibrary.Email.EmailSettingTypes.ClientOnboarding_New, True, AttachmentPaths, "", "", False, -1, 0, Nothing)
+                                                    SharedObjects.Globals.gUsr), EmailLibrary.Email.EmailSettingTypes.Email_Alert, True, AttachmentPaths, "", "", False, -1, 0, Nothing)
                                 .Show()
                             End With
                         Else

@@ -1,6 +1,6 @@
 using Telmevia.AP.BLL;
-using Telmevia.Exceptions;
-using TelmeviaData;
+using Caliber.Exceptions;
+using CaliberData;
 using AlmeVo;
 using System;
 

@@ -1,5 +1,5 @@
 using Telmevia.AP.BLL;
-using TelmeviaData;
+using CaliberData;
 using AlmeVo;
 using System;
 using System.Collections.Generic;

@@ -1,4 +1,4 @@
-using TelmeviaData;
+using CaliberData;
 using Common_Objects;
 
 namespace Telmevia.AP.BLL

@@ -1,5 +1,5 @@
 using Telmevia.AP.BLL;
-using TelmeviaData;
+using CaliberData;
 using System.Data;
 using System.Linq;
 

@@ -51,9 +51,9 @@ Public Class LetterStream : Inherits Provider
         End Set
     End Property
 
-    Public Overrides ReadOnly Property PrinterProvider As Enums.PrintingProviders
+    Public Overrides ReadOnly Property PrinterProvider As AlmeVo.Enums.PrintingProviders
         Get
-            Return Enums.PrintingProviders.LetterStream
+            Return AlmeVo.Enums.PrintingProviders.LetterStream
         End Get
     End Property
 #End Region
@@ -635,7 +635,7 @@ Public Class LetterStream : Inherits Provider
                 xRoot = xRoot.FirstChild
                 mMessageType = xRoot.Attributes.GetNamedItem("type").Value
 
-                For Each xnode As Xml.XmlNode In xRoot.ChildNodes
+                For Each xnode As System.Xml.XmlNode In xRoot.ChildNodes
                     Select Case xnode.Name
                         Case "code" : mCode = xnode.InnerText
                         Case "details" : mDetails = xnode.InnerText
@@ -644,7 +644,7 @@ Public Class LetterStream : Inherits Provider
                         Case "cost" : mCost = xnode.InnerText
                         Case "doc"
                             Dim nd As New LetterStream.Doc
-                            For Each xnodeSub As Xml.XmlNode In xnode.ChildNodes
+                            For Each xnodeSub As System.Xml.XmlNode In xnode.ChildNodes
                                 Select Case xnodeSub.Name
                                     Case "id" : nd.ID = xnodeSub.InnerText
                                     Case "job" : nd.Job = xnodeSub.InnerText
@@ -689,7 +689,7 @@ Public Class LetterStream : Inherits Provider
                 xRoot = xRoot.FirstChild
                 mMessageType = xRoot.Attributes.GetNamedItem("type").Value
 
-                For Each xnode As Xml.XmlNode In xRoot.ChildNodes
+                For Each xnode As System.Xml.XmlNode In xRoot.ChildNodes
                     Select Case xnode.Name
                         Case "job"
                             For Each xnodeJob As Object In xnode.ChildNodes
@@ -816,7 +816,7 @@ Public Class LetterStream : Inherits Provider
                 xRoot = xRoot.FirstChild
                 Dim messageType As String = xRoot.Attributes.GetNamedItem("type").Value
 
-                For Each xnode As Xml.XmlNode In xRoot.ChildNodes
+                For Each xnode As System.Xml.XmlNode In xRoot.ChildNodes
                     Select Case xnode.Name
                         Case "job"
                             Dim js As New LetterStream.JobStatus

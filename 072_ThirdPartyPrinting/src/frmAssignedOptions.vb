@@ -72,7 +72,7 @@ Public Class frmAssignedOptions
                             ' Clearing first means a repeated option name rebuilds the list
                             ' instead of appending to it. The last occurrence wins.
                             cboLSMailType.Items.Clear()
-                            For Each pv In d.PossibleValues
+                            For Each pv As String In d.PossibleValues
                                 cboLSMailType.Items.Add(pv)
                                 ' Selection needs an exact match against a possible value. If
                                 ' d.Value matches none, the combo is left with no selection.
@@ -80,7 +80,7 @@ Public Class frmAssignedOptions
                             Next
                         Case "paper"
                             cboLSPaper.Items.Clear()
-                            For Each pv In d.PossibleValues
+                            For Each pv As String In d.PossibleValues
                                 cboLSPaper.Items.Add(pv)
                                 If pv = d.Value Then cboLSPaper.SelectedItem = pv
                             Next
@@ -112,13 +112,13 @@ Public Class frmAssignedOptions
                     Select Case d.Name.ToLower
                         Case "postage"
                             cboPPPPostage.Items.Clear()
-                            For Each pv In d.PossibleValues
+                            For Each pv As String In d.PossibleValues
                                 cboPPPPostage.Items.Add(pv)
                                 If pv = d.Value Then cboPPPPostage.SelectedItem = pv
                             Next
                         Case "paper color"
                             cboPPPPaperColor.Items.Clear()
-                            For Each pv In d.PossibleValues
+                            For Each pv As String In d.PossibleValues
                                 cboPPPPaperColor.Items.Add(pv)
                                 If pv = d.Value Then cboPPPPaperColor.SelectedItem = pv
                             Next
@@ -137,13 +137,13 @@ Public Class frmAssignedOptions
                     Select Case d.Name.ToLower
                         Case "postage"
                             cboSDPostage.Items.Clear()
-                            For Each pv In d.PossibleValues
+                            For Each pv As String In d.PossibleValues
                                 cboSDPostage.Items.Add(pv)
                                 If pv = d.Value Then cboSDPostage.SelectedItem = pv
                             Next
                         Case "paper color"
                             cboSDPaperColor.Items.Clear()
-                            For Each pv In d.PossibleValues
+                            For Each pv As String In d.PossibleValues
                                 cboSDPaperColor.Items.Add(pv)
                                 If pv = d.Value Then cboSDPaperColor.SelectedItem = pv
                             Next

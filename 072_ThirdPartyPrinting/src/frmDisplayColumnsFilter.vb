@@ -32,7 +32,7 @@ Public Class frmDisplayColumnsFilter
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
-        Me.Icon = Globals.Favicon
+        Me.Icon = SharedObjects.Globals.Favicon
         settings = fset
     End Sub
 

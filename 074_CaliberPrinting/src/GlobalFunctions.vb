@@ -27,7 +27,7 @@ Module Globals
             ' connection assigned through the setter leaves the flag unchanged.
             If gDT Is Nothing Then
                 gDT = New Data
-                gCaliberExpress = gDT.IsCaliberExpress()
+                gCaliberExpress = gDT.IsCaliberExpress(True)
             End If
 
             Return gDT

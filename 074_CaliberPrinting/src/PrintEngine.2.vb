@@ -16,7 +16,6 @@ Partial Public Class PrintEngine
 
 	'Events
 
-	Private Property pd As New PrintDialog
 
 	Private mCoupClient As Integer = 0
 
@@ -32,7 +31,6 @@ Partial Public Class PrintEngine
 
 	Private mDicTemplates As New Dictionary(Of Integer, Common_Objects.Template)()
 
-	Public Property Documents As List(Of PrintDocument)
 
 	Public Sub New()
 		EO.Pdf.Runtime.AddLicense("YOUR-EO-PDF-LICENSE-KEY")

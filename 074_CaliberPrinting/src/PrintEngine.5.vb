@@ -323,7 +323,7 @@ Partial Public Class PrintEngine
                             End If
 
                             For Each p As Picture In Pictures
-                                Dim sb As New Text.StringBuilder
+                                Dim sb As New System.Text.StringBuilder
 
                                 ' The 200x200 default applies only when both limits are zero, and
                                 ' it is written back into fc.

@@ -295,7 +295,7 @@ Partial Public Class PrintEngine
                                 If content IsNot Nothing Then
                                     ' Encoding.Default is the system ANSI code page, which matches
                                     ' how RTF text is stored as single bytes.
-                                    t.RTF = Text.Encoding.Default.GetString(content)
+                                    t.RTF = System.Text.Encoding.Default.GetString(content)
                                 End If
                             Catch exR As Exception
                                 eMsg = exR.Message

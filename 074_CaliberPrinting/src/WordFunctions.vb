@@ -476,13 +476,13 @@ Module WordFunctions
         Dim LineColl As String() = lblSet.Format.Split(vbLf)
         Dim MergeFields As String() = {"[AccountNumber]", "[Address1]", "[Address2]", "[City]", "[DisplayName]", "[State]", "[ZipCode]", "[Country]", "[UnitNumber]", "[LotNumber]", "[ParcelNumber]", "[Title]", "[GroupName]"}
         Select Case lblSet.TextCase
-            Case LabelSetting.TextCases.InitialCaps
+            Case LabelSetting.TextCases.Proper
                 ' lower is applied before Caps so upper-case data such as "SMITH" comes out as
                 ' "Smith".
                 Textcase = " \*lower \*Caps"
-            Case LabelSetting.TextCases.AllCaps
+            Case LabelSetting.TextCases.Upper
                 Textcase = " \* UPPER"
-            Case LabelSetting.TextCases.AllLower
+            Case LabelSetting.TextCases.Lower
                 Textcase = " \* lower"
             Case Else 'None
                 Textcase = ""

@@ -47,7 +47,29 @@ namespace ErrorReporting
             GetDocumentFromClientFile = 24,
             SaveDocToArchive = 25,
             MergeMiscBatchDocuments = 26,
-            AddExtraDocument = 27
+            AddExtraDocument = 27,
+            // The kinds of failure the printing files (074) log; those that name a step above are joined to it.
+            Query_Issue = 28,
+            PrintingRuntimeError = 29,
+            NoDataFied = 30,
+            FailureToFillTemplate = 31,
+            Print_Labels_Failure = 32,
+            DatasourceFailure = 33,
+            SQL_ERROR = 34,
+            RetrieveTemplateError = 35,
+            PrepareErrorGeneral = 36,
+            REG_VIOLATION_SAVE_SELECTED_FILE_ERROR = 37,
+            REG_MAINTENANCE_SAVE_SELECTED_FILE_ERROR = 38,
+            REG_VIOLATION_PRINTER_ERROR = 39,
+            Other_Error = 40,
+            writeFailure = 41,
+            printFailure = 42,
+            ImageNotLoaded = 43,
+            GeneratingStatementBlockedOut = 44,
+            General = 45,
+            Mark_Successful = MarkAllSuccessful,
+            Attach_Document = AttachDocumentsToRecipientRecords,
+            MergeErrors = MergeDocuments
         }
     }
 }

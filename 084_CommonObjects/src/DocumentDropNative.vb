@@ -7,7 +7,7 @@ Imports System.Text
 ''' <summary>
 ''' The control a FileDropTarget works for: told when a drag enters, moves, leaves and drops.
 ''' </summary>
-Public Interface IDropTargetControl
+Friend Interface IDropTargetControl
     Sub DragEnter(ByVal filename As String)
     Sub DragOver()
     Sub DragLeave()
@@ -15,11 +15,11 @@ Public Interface IDropTargetControl
     Sub Activate()
 End Interface
 
-Public Delegate Sub FilenameDroppedHandler(ByVal sender As Object, ByVal filename As String)
-Public Delegate Sub StreamDroppedHandler(ByVal sender As Object, ByVal filename As String, ByVal stream As NativeMethods.IStream)
-Public Delegate Sub StorageDroppedHandler(ByVal sender As Object, ByVal filename As String, ByVal storage As NativeMethods.IStorage)
+Friend Delegate Sub FilenameDroppedHandler(ByVal sender As Object, ByVal filename As String)
+Friend Delegate Sub StreamDroppedHandler(ByVal sender As Object, ByVal filename As String, ByVal stream As NativeMethods.IStream)
+Friend Delegate Sub StorageDroppedHandler(ByVal sender As Object, ByVal filename As String, ByVal storage As NativeMethods.IStorage)
 
-Public NotInheritable Class NativeMethods
+Friend NotInheritable Class NativeMethods
 
     Private Sub New()
     End Sub

@@ -4,11 +4,12 @@ Imports AlmeVo
 ' The files of this part call these names through this part's own Globals and Functions modules,
 ' and call BuildParam bare, while what they name stands elsewhere: SharedObjects.Globals (gUsr,
 ' Favicon), AlmeVo.Globals (gBrandName), SharedObjects.Functions (ENCRYPT64 ...), ThemeTools.Functions
-' (PaintGradient) and AlmeVo.BuildParam.BuildParam. Each member here hands the call on to it.
+' (PaintGradient) and AlmeVo.BuildParam.BuildParam. Each member here hands the call on to it; all are
+' Friend, so parts that import Common_Objects next to those namespaces see no second name.
 
 Partial Public Module Globals
 
-    Public Property gUsr As SharedObjects.Usr
+    Friend Property gUsr As SharedObjects.Usr
         Get
             Return SharedObjects.Globals.gUsr
         End Get
@@ -17,13 +18,13 @@ Partial Public Module Globals
         End Set
     End Property
 
-    Public ReadOnly Property Favicon As System.Drawing.Icon
+    Friend ReadOnly Property Favicon As System.Drawing.Icon
         Get
             Return SharedObjects.Globals.Favicon
         End Get
     End Property
 
-    Public Property gBrandName As String
+    Friend Property gBrandName As String
         Get
             Return AlmeVo.Globals.gBrandName
         End Get
@@ -36,7 +37,7 @@ Partial Public Module Globals
     ''' The client's AR accounting basis, read through the shared connection (GetClientARBasis);
     ''' -1 when the lookup gives nothing.
     ''' </summary>
-    Public Function GetClientARBasis(ByVal ClientID As Integer) As AlmeVo.Enums.AccountingBasis
+    Friend Function GetClientARBasis(ByVal ClientID As Integer) As AlmeVo.Enums.AccountingBasis
         Dim eMsg As String = ""
         Dim ab As AlmeVo.Enums.AccountingBasis = -1
         DT.SelectScalarInteger("EXEC GetClientARBasis " & xNullFunctions.iNull(ClientID, 1, True), ab, eMsg)

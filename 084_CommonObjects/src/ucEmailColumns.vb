@@ -2,7 +2,7 @@
 ''' The columns of the ucEmail grid by index, as the scheduler settings forms read them through
 ''' ucEmail.GetCellValue: the address, then the filler column.
 ''' </summary>
-Public Enum eColumns
+Friend Enum eColumns
     emailaddress = 0
     fill = 1
 End Enum

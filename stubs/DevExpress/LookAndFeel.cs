@@ -33,6 +33,15 @@ namespace DevExpress.LookAndFeel
     }
 }
 
+namespace DevExpress.UserSkins
+{
+    /// <summary>The extra skin set: the stand-in paints with WinForms, so there is nothing to add.</summary>
+    public static class BonusSkins
+    {
+        public static void Register() { }
+    }
+}
+
 namespace DevExpress.Skins
 {
     /// <summary>An element of a skin: its colours.</summary>

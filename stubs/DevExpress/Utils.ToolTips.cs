@@ -8,6 +8,14 @@ using System.Windows.Forms;
 
 namespace DevExpress.Utils
 {
+    /// <summary>Mouse arguments that a handler may mark as handled.</summary>
+    public class DXMouseEventArgs : MouseEventArgs
+    {
+        public DXMouseEventArgs(MouseButtons buttons, int clicks, int x, int y, int delta) : base(buttons, clicks, x, y, delta) { }
+        public bool Handled { get; set; }
+        public static DXMouseEventArgs GetMouseArgs(EventArgs e) => e as DXMouseEventArgs ?? (e is MouseEventArgs m ? new DXMouseEventArgs(m.Button, m.Clicks, m.X, m.Y, m.Delta) : new DXMouseEventArgs(MouseButtons.None, 0, 0, 0, 0));
+    }
+
     public enum ToolTipType { Default = 0, Standard, SuperTip, Flyout }
 
     /// <summary>What a tooltip shows for an object: a text or a super tooltip.</summary>

@@ -314,7 +314,21 @@ namespace DevExpress.Utils.Drawing
         public void DrawRectangle(Pen p, Rectangle r) => Graphics.DrawRectangle(p, r);
         public void DrawString(string s, Font f, Brush b, Rectangle r, StringFormat sf) => Graphics.DrawString(s, f, b, r, sf);
         public void DrawImage(Image i, Rectangle r) => Graphics.DrawImage(i, r);
+        /// <summary>Paints images of an image collection on this cache.</summary>
+        public ObjectPainterHelper Paint { get; } = new ObjectPainterHelper();
         public void Dispose() { }
+    }
+
+    public class ObjectPainterHelper
+    {
+        /// <summary>Draws image number imageIndex of the collection into the bounds.</summary>
+        public void DrawImage(GraphicsCache cache, ImageCollection images, int imageIndex, Rectangle bounds, bool enabled)
+        {
+            var img = images?.Images[imageIndex];
+            if (img == null) return;
+            if (enabled) cache.Graphics.DrawImage(img, bounds);
+            else System.Windows.Forms.ControlPaint.DrawImageDisabled(cache.Graphics, img, bounds.X, bounds.Y, Color.Transparent);
+        }
     }
 
     public enum ObjectState { Normal = 0, Hot = 1, Pressed = 2, Disabled = 4, Selected = 8 }

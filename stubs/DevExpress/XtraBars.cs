@@ -53,6 +53,10 @@ namespace DevExpress.XtraBars
         public BarManager Manager { get; set; }
     }
 
+    /// <summary>A dock control the form places itself (in any container); a bar whose
+    /// StandaloneBarDockControl is set shows in it.</summary>
+    public class StandaloneBarDockControl : BarDockControl { }
+
     public class BarDockControls : IEnumerable<BarDockControl>
     {
         internal readonly List<BarDockControl> list = new List<BarDockControl>();
@@ -98,6 +102,8 @@ namespace DevExpress.XtraBars
         public bool AllowCustomization { get; set; } = true;
         public bool AllowQuickCustomization { get; set; } = true;
         public int MaxItemId { get; set; }
+        /// <summary>The editors' repository items that the manager's BarEditItems use.</summary>
+        public RepositoryItemCollection RepositoryItems { get; } = new RepositoryItemCollection();
         public Bar MainMenu { get; set; }
         public Bar StatusBar { get; set; }
         public event ItemClickEventHandler ItemClick;
@@ -111,7 +117,7 @@ namespace DevExpress.XtraBars
                 if (form == value) return;
                 if (form != null) foreach (var d in DockControls) if (d.Parent == form) form.Controls.Remove(d);
                 form = value;
-                if (form != null) foreach (var d in DockControls) form.Controls.Add(d);
+                if (form != null) foreach (var d in DockControls) if (!(d is StandaloneBarDockControl)) form.Controls.Add(d);
             }
         }
         public void BeginInit() { }
@@ -209,12 +215,14 @@ namespace DevExpress.XtraBars
         public LinksInfo LinksPersistInfo { get; } = new LinksInfo();
         public BarManager Manager { get => manager; set { manager = value; if (value != null && !value.Bars.Contains(this)) value.Bars.Add(this); Place(); } }
         public BarDockStyle DockStyle { get => dockStyle; set { dockStyle = value; Place(); } }
+        StandaloneBarDockControl standalone;
+        public StandaloneBarDockControl StandaloneBarDockControl { get => standalone; set { standalone = value; Place(); } }
         /// <summary>The sides the bar may dock to.</summary>
         public BarCanDockStyle CanDockStyle { get; set; } = BarCanDockStyle.All;
         void Place()
         {
             Strip.Parent?.Controls.Remove(Strip);
-            var dock = manager?.DockControls[dockStyle];
+            var dock = standalone ?? manager?.DockControls[dockStyle];
             if (dock != null) dock.Controls.Add(Strip);
         }
         /// <summary>Shows an item on this bar and returns the new link.</summary>
@@ -380,6 +388,13 @@ namespace DevExpress.XtraBars
         public int GroupIndex { get; set; }
         public PopupMenu DropDownControl { get; set; }
         public bool ActAsDropDown { get; set; }
+        bool allowDrawArrow = true;
+        /// <summary>Whether a drop-down button's links show their arrow.</summary>
+        public bool AllowDrawArrow
+        {
+            get => allowDrawArrow;
+            set { allowDrawArrow = value; foreach (var l in Links) if (l.ToolItem is ToolStripDropDownButton d) d.ShowDropDownArrow = value; }
+        }
         public event ItemClickEventHandler DownChanged;
         public bool Down
         {
@@ -434,6 +449,9 @@ namespace DevExpress.XtraBars
         public BarEditItem(BarManager manager, RepositoryItem edit) { Edit = edit; manager?.Items.Add(this); }
         public RepositoryItem Edit { get; set; }
         public int EditWidth { get => editWidth; set { editWidth = value; foreach (var l in Links) if (l.ToolItem is ToolStripControlHost h) h.Width = value; } }
+        /// <summary>The editor's size in the bar: its width is EditWidth.</summary>
+        public Size Size { get => new Size(EditWidth, editHeight); set { editHeight = value.Height; EditWidth = value.Width; } }
+        int editHeight = 20;
         public event EventHandler EditValueChanged;
         public object EditValue
         {

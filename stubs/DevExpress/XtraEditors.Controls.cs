@@ -15,7 +15,6 @@ namespace DevExpress.XtraEditors.Controls
     public enum TextEditStyles { Standard = 0, DisableTextEditor = 1, HideTextEditor = 2 }
     public enum BorderStyles { Default = 0, NoBorder, Simple, Flat, HotFlat, UltraFlat, Style3D, Office2003 }
     public enum CheckStyles { Standard = 0, Radio, UserDefined }
-    public enum PopupCloseMode { Normal = 0, Immediate, ButtonClick, CloseUpKey, Cancel }
     public enum ShowDropDown { SingleClick = 0, DoubleClick, Never }
     public enum HighlightStyle { Default = 0, Skinned, Standard }
 
@@ -24,6 +23,7 @@ namespace DevExpress.XtraEditors.Controls
     {
         public Image Image { get; set; }
         public ImageLocation Location { get; set; }
+        public ImageAlignToText ImageToTextAlignment { get; set; }
         public DevExpress.XtraBars.ImageUri ImageUri { get; } = new DevExpress.XtraBars.ImageUri();
     }
 

@@ -7,6 +7,8 @@ using DevExpress.XtraEditors.Repository;
 
 namespace DevExpress.XtraEditors
 {
+    public enum PopupCloseMode { Normal = 0, Immediate, ButtonClick, CloseUpKey, Cancel }
+
     /// <summary>The panel a popup container editor shows as its drop-down.</summary>
     public class PopupContainerControl : Panel
     {

@@ -129,8 +129,10 @@ namespace DevExpress.XtraEditors.Repository
         public BorderStyles ButtonsStyle { get; set; }
         public event ButtonPressedEventHandler ButtonClick;
         public event ButtonPressedEventHandler ButtonPressed;
+        /// <summary>Raised with ButtonClick (a click on any of the buttons).</summary>
+        public event EventHandler Click;
         internal void RaiseButtonPressed(object sender, ButtonPressedEventArgs e) => ButtonPressed?.Invoke(sender, e);
-        internal void RaiseButtonClick(object sender, ButtonPressedEventArgs e) => ButtonClick?.Invoke(sender, e);
+        internal void RaiseButtonClick(object sender, ButtonPressedEventArgs e) { ButtonClick?.Invoke(sender, e); Click?.Invoke(sender, e); }
         public override BaseEdit CreateEditor() { var e = new ButtonEdit(); e.Properties.Assign(this); return e; }
         public override void Assign(RepositoryItem item)
         {
@@ -278,6 +280,9 @@ namespace DevExpress.XtraEditors.Repository
         public bool AcceptsReturn { get; set; } = true;
         public bool AcceptsTab { get; set; }
         public int LinesCount { get; set; }
+        ContextMenuStrip contextMenu;
+        /// <summary>The menu a right-click on the memo opens.</summary>
+        public ContextMenuStrip ContextMenuStrip { get => contextMenu; set { contextMenu = value; if (OwnerEdit != null) OwnerEdit.ContextMenuStrip = value; } }
         public override BaseEdit CreateEditor() { var e = new MemoEdit(); e.Properties.Assign(this); return e; }
     }
 
@@ -286,6 +291,9 @@ namespace DevExpress.XtraEditors.Repository
         string caption = "";
         public RepositoryItemCheckEdit() { }
         public override string EditorTypeName => "CheckEdit";
+        public bool FullFocusRect { get; set; }
+        public event System.Windows.Forms.MouseEventHandler MouseWheel;
+        internal void RaiseMouseWheel(object sender, System.Windows.Forms.MouseEventArgs e) => MouseWheel?.Invoke(sender, e);
         public string Caption { get => caption; set { caption = value ?? ""; OnPropertiesChanged(); } }
         /// <summary>Kept as set; the editor keeps the size its designer gives it.</summary>
         public bool AutoWidth { get; set; }

@@ -548,6 +548,9 @@ namespace DevExpress.XtraEditors
             if (Properties.ReadOnly) return;
             Value = Value + (isUp ? Properties.Increment : -Properties.Increment);
         }
+        /// <summary>Raised after Value changes (with EditValueChanged).</summary>
+        public event EventHandler ValueChanged;
+        protected override void OnEditValueChanged() { base.OnEditValueChanged(); ValueChanged?.Invoke(this, EventArgs.Empty); }
     }
 
     /// <summary>A multi-line text editor.</summary>
@@ -583,6 +586,7 @@ namespace DevExpress.XtraEditors
             Controls.Add(box);
             box.CheckStateChanged += (s, e) => { if (!syncing) EditValue = Properties.GetValueByState(box.CheckState); };
             box.Click += (s, e) => OnClick(e);
+            box.MouseWheel += (s, e) => (Properties as RepositoryItemCheckEdit)?.RaiseMouseWheel(this, e);
             box.KeyDown += (s, e) => OnKeyDown(e);
             EditValue = false;
             Size = new Size(75, 19);
@@ -694,6 +698,7 @@ namespace DevExpress.XtraEditors
         public object ImageList { get; set; }
         public int ImageIndex { get; set; } = -1;
         public Image SvgImage { get; set; }
+        public Size SvgImageSize { get; set; }
         public DevExpress.XtraBars.ImageUri ImageUri { get; set; } = new DevExpress.XtraBars.ImageUri();
     }
 
@@ -825,7 +830,7 @@ namespace DevExpress.XtraEditors
         public object GetItemValue(int index) => Items[index] is ListBoxItem li ? li.Value : Items[index];
         public void ForceInitialize() { }
         /// <summary>Orders the items by their text.</summary>
-        protected void DoSort()
+        protected virtual void DoSort()
         {
             if (DataSource != null) return;
             var arr = new object[Items.Count];

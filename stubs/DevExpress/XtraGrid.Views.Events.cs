@@ -54,6 +54,40 @@ namespace DevExpress.XtraGrid.Views.Grid
         public bool Handled { get; set; }
     }
     public delegate void FooterCellCustomDrawEventHandler(object sender, FooterCellCustomDrawEventArgs e);
+
+    public enum GridEditingMode { Default = 0, Inplace, EditForm, EditFormInplace, EditFormInplaceHideCurrentRow }
+
+    public class GridOptionsNavigation
+    {
+        public bool AutoFocusNewRow { get; set; }
+        public bool AutoMoveRowFocus { get; set; } = true;
+        public bool EnterMoveNextColumn { get; set; }
+    }
+
+    /// <summary>What the row indicator cell shows: the row's number as text, and an image.</summary>
+    public class IndicatorObjectInfoArgs
+    {
+        internal IndicatorObjectInfoArgs(int rowHandle) { RowHandle = rowHandle; }
+        public int RowHandle { get; }
+        public bool IsRowIndicator => RowHandle >= 0;
+        public string DisplayText { get; set; }
+        public int ImageIndex { get; set; } = -1;
+        public object ImageCollection { get; set; }
+    }
+
+    public class RowIndicatorCustomDrawEventArgs : EventArgs
+    {
+        public RowIndicatorCustomDrawEventArgs(GraphicsCache cache, Rectangle bounds, AppearanceObject appearance, int rowHandle)
+        { Cache = cache; Bounds = bounds; Appearance = appearance; RowHandle = rowHandle; Info = new IndicatorObjectInfoArgs(rowHandle); }
+        public GraphicsCache Cache { get; }
+        public Graphics Graphics => Cache.Graphics;
+        public Rectangle Bounds { get; }
+        public AppearanceObject Appearance { get; }
+        public int RowHandle { get; }
+        public IndicatorObjectInfoArgs Info { get; }
+        public bool Handled { get; set; }
+    }
+    public delegate void RowIndicatorCustomDrawEventHandler(object sender, RowIndicatorCustomDrawEventArgs e);
 }
 
 namespace DevExpress.XtraEditors.Controls

@@ -704,6 +704,7 @@ namespace DevExpress.XtraGrid.Views.Base
 
     public class ColumnViewOptionsBehavior
     {
+        public Grid.GridEditingMode EditingMode { get; set; }
         public bool Editable { get; set; } = true;
         public bool ReadOnly { get; set; }
         public DefaultBoolean AllowAddRows { get; set; }
@@ -960,7 +961,7 @@ namespace DevExpress.XtraGrid.Views.Grid
     }
 
     /// <summary>The table view of a grid.</summary>
-    public class GridView : ColumnView
+    public partial class GridView : ColumnView
     {
         GridControl hooked;
         int rowHeight = -1;
@@ -995,6 +996,24 @@ namespace DevExpress.XtraGrid.Views.Grid
         public event EventHandler ColumnWidthChanged;
         public event PopupMenuShowingEventHandler PopupMenuShowing;
         public event CustomRowCellEditEventHandler CustomRowCellEdit;
+        /// <summary>Raised for each row indicator cell (the row header) being painted.</summary>
+        public event RowIndicatorCustomDrawEventHandler CustomDrawRowIndicator;
+        public GridOptionsNavigation OptionsNavigation { get; } = new GridOptionsNavigation();
+        int indicatorWidth = -1;
+        public int IndicatorWidth { get => indicatorWidth; set { indicatorWidth = value; if (GridControl != null && value > 0) GridControl.Grid.RowHeadersWidth = Math.Max(4, value); } }
+        int columnPanelRowHeight = -1;
+        public int ColumnPanelRowHeight { get => columnPanelRowHeight; set { columnPanelRowHeight = value; if (GridControl != null && value > 0) GridControl.Grid.ColumnHeadersHeight = Math.Max(4, value); } }
+        public XtraEditors.Controls.BorderStyles BorderStyle { get; set; }
+        /// <summary>Edits the focused row: the edit form of this view is the row itself, put in edit mode at its first editable cell.</summary>
+        public void ShowEditForm()
+        {
+            if (GridControl == null || !IsValidRowHandle(FocusedRowHandle) || !Editable) return;
+            var g = GridControl.Grid;
+            var col = g.Columns.Cast<DataGridViewColumn>().FirstOrDefault(c => !c.ReadOnly && c.Visible);
+            if (col == null) return;
+            g.CurrentCell = g.Rows[FocusedRowHandle].Cells[col.Index];
+            ShowEditor();
+        }
         /// <summary>Raised for each footer cell the view draws (this view draws no footer).</summary>
         public event FooterCellCustomDrawEventHandler CustomDrawFooterCell;
         /// <summary>The editor CustomRowCellEdit chose for the cell being edited.</summary>
@@ -1061,6 +1080,8 @@ namespace DevExpress.XtraGrid.Views.Grid
             g.AutoSizeColumnsMode = OptionsView.ColumnAutoWidth ? DataGridViewAutoSizeColumnsMode.Fill : DataGridViewAutoSizeColumnsMode.None;
             g.CellBorderStyle = OptionsView.ShowVerticalLines == DefaultBoolean.False ? DataGridViewCellBorderStyle.SingleHorizontal : DataGridViewCellBorderStyle.Single;
             if (rowHeight > 0) g.RowTemplate.Height = rowHeight;
+            if (indicatorWidth > 0) g.RowHeadersWidth = Math.Max(4, indicatorWidth);
+            if (columnPanelRowHeight > 0) { g.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing; g.ColumnHeadersHeight = Math.Max(4, columnPanelRowHeight); }
             if (autoFill != null && !OptionsView.ColumnAutoWidth)
                 foreach (DataGridViewColumn dc in g.Columns) dc.AutoSizeMode = dc.Tag == autoFill ? DataGridViewAutoSizeColumnMode.Fill : DataGridViewAutoSizeColumnMode.NotSet;
             g.AlternatingRowsDefaultCellStyle.BackColor = OptionsView.EnableAppearanceOddRow && Appearance.OddRow.Options.UseBackColor ? Appearance.OddRow.BackColor : Color.Empty;
@@ -1164,6 +1185,15 @@ namespace DevExpress.XtraGrid.Views.Grid
             };
             g.CellPainting += (s, e) =>
             {
+                if (e.ColumnIndex < 0 && e.RowIndex >= 0 && e.RowIndex < RowCount && CustomDrawRowIndicator != null)
+                {
+                    var ia = new RowIndicatorCustomDrawEventArgs(new GraphicsCache(e.Graphics), e.CellBounds,
+                        new AppearanceObject { BackColor = e.CellStyle.BackColor, ForeColor = e.CellStyle.ForeColor, Font = e.CellStyle.Font }, e.RowIndex);
+                    ia.Info.DisplayText = (e.RowIndex + 1).ToString(CultureInfo.CurrentCulture);
+                    CustomDrawRowIndicator(this, ia);
+                    e.Handled = ia.Handled;
+                    return;
+                }
                 if (e.RowIndex < 0)
                 {
                     if (e.ColumnIndex < 0 || CustomDrawColumnHeader == null) return;

@@ -26,6 +26,8 @@ namespace DevExpress.XtraGrid
     /// <summary>The grid control: holds a data source and shows it through its MainView.</summary>
     public class GridControl : Control, ISupportInitialize
     {
+        /// <summary>The bar manager whose menus the grid uses (072's print-job grid sets it).</summary>
+        public System.ComponentModel.Component MenuManager { get; set; }
         public const int InvalidRowHandle = -2147483648;
         public const int NewItemRowHandle = -2147483647;
         public const int AutoFilterRowHandle = -2147483646;
@@ -59,6 +61,10 @@ namespace DevExpress.XtraGrid
         public event EventHandler DataSourceChanged;
         public RepositoryItemCollection RepositoryItems { get; } = new RepositoryItemCollection();
         public List<BaseView> ViewCollection { get; } = new List<BaseView>();
+        /// <summary>The views the grid holds, its MainView among them.</summary>
+        public List<BaseView> Views => ViewCollection;
+        /// <summary>The view shown at a point of the grid: its MainView (details open in their own window).</summary>
+        public BaseView GetViewAt(Point pt) => ClientRectangle.Contains(pt) ? MainView : null;
         public GridLevelNode LevelTree { get; } = new GridLevelNode();
         public bool UseEmbeddedNavigator { get; set; }
         public LookAndFeel.UserLookAndFeel LookAndFeel { get; } = new LookAndFeel.UserLookAndFeel(null);
@@ -125,13 +131,6 @@ namespace DevExpress.XtraGrid
         public BaseView LevelTemplate { get; set; }
     }
 
-    /// <summary>Mouse arguments that a handler may mark as handled.</summary>
-    public class DXMouseEventArgs : MouseEventArgs
-    {
-        public DXMouseEventArgs(MouseButtons buttons, int clicks, int x, int y, int delta) : base(buttons, clicks, x, y, delta) { }
-        public bool Handled { get; set; }
-        public static DXMouseEventArgs GetMouseArgs(EventArgs e) => e as DXMouseEventArgs ?? (e is MouseEventArgs m ? new DXMouseEventArgs(m.Button, m.Clicks, m.X, m.Y, m.Delta) : new DXMouseEventArgs(MouseButtons.None, 0, 0, 0, 0));
-    }
 }
 
 namespace DevExpress.XtraGrid.Columns

@@ -6,6 +6,7 @@ using System.Drawing;
 namespace DevExpress.XtraLayout.Utils
 {
     public enum LayoutVisibility { Always = 0, Never, OnlyInCustomization, OnlyInRuntime }
+    public enum InsertType { Left = 0, Right, Top, Bottom, Before, After }
 }
 
 namespace DevExpress.XtraLayout
@@ -19,6 +20,9 @@ namespace DevExpress.XtraLayout
     /// <summary>An item that shows only its caption text.</summary>
     public class SimpleLabelItem : BaseLayoutItem
     {
+        /// <summary>Raised when the label's caption is clicked.</summary>
+        public event System.EventHandler Click;
+        internal void RaiseClick() => Click?.Invoke(this, System.EventArgs.Empty);
         public SimpleLabelItemImageOptions ImageOptions { get; } = new SimpleLabelItemImageOptions();
     }
 

@@ -39,6 +39,16 @@ namespace DevExpress.XtraLayout
 {
     public enum SizeConstraintsType { Default = 0, SupportHorzAlignment, Custom }
 
+    public class OptionsFocus
+    {
+        public bool EnableAutoTabOrder { get; set; } = true;
+    }
+
+    public class LayoutOptionsView
+    {
+        public bool UseDefaultDragAndDropRendering { get; set; } = true;
+    }
+
     public class OptionsCustomizationForm
     {
         public Rectangle DesignTimeCustomizationFormPositionAndSize { get; set; }
@@ -62,6 +72,7 @@ namespace DevExpress.XtraLayout
         public Size MaxSize { get; set; }
         public SizeConstraintsType SizeConstraintsType { get; set; }
         public bool AllowHotTrack { get; set; } = true;
+        public string CustomizationFormText { get; set; } = "";
         public DevExpress.XtraLayout.Utils.Padding Padding { get; set; } = new DevExpress.XtraLayout.Utils.Padding(2);
         public object Tag { get; set; }
         public bool Enabled { get => enabled && (Parent == null || Parent.Enabled); set { enabled = value; Owner?.UpdateLayout(); } }
@@ -80,6 +91,22 @@ namespace DevExpress.XtraLayout
     public class LayoutControlItem : BaseLayoutItem
     {
         public Control Control { get; set; }
+        public ContentAlignment ControlAlignment { get; set; } = ContentAlignment.MiddleLeft;
+        public bool TrimClientAreaToControl { get; set; } = true;
+        public bool FillControlToClientArea { get; set; } = true;
+        /// <summary>Puts this item where the other item stands and the other one next to it (after it
+        /// for Before, before it for After), in the row or column the two share.</summary>
+        public void Move(BaseLayoutItem target, DevExpress.XtraLayout.Utils.InsertType insertType)
+        {
+            if (target == null || target == this) return;
+            bool horizontal = target.Location.Y == Location.Y;
+            var first = insertType == DevExpress.XtraLayout.Utils.InsertType.Before ? (BaseLayoutItem)this : target;
+            var second = first == this ? target : (BaseLayoutItem)this;
+            var start = new Point(Math.Min(Location.X, target.Location.X), Math.Min(Location.Y, target.Location.Y));
+            first.Location = start;
+            second.Location = horizontal ? new Point(start.X + first.Size.Width, start.Y) : new Point(start.X, start.Y + first.Size.Height);
+            Owner?.UpdateLayout();
+        }
     }
 
     /// <summary>An item that holds nothing: space between others.</summary>
@@ -109,6 +136,7 @@ namespace DevExpress.XtraLayout
         public LayoutControlGroup() { Items = new LayoutGroupItemCollection(this); }
         public LayoutGroupItemCollection Items { get; }
         public bool GroupBordersVisible { get; set; } = true;
+        public DevExpress.XtraLayout.Utils.Padding Spacing { get; set; }
         public DefaultBoolean EnableIndentsWithoutBorders { get; set; }
         internal override LayoutControl Owner => Root ?? Parent?.Owner;
         /// <summary>The indents around the group's items: left, top, right, bottom.</summary>
@@ -125,6 +153,11 @@ namespace DevExpress.XtraLayout
         readonly List<Tuple<Rectangle, string>> frames = new List<Tuple<Rectangle, string>>();
         public LayoutControl() { SetStyle(ControlStyles.ResizeRedraw | ControlStyles.OptimizedDoubleBuffer, true); }
         public OptionsCustomizationForm OptionsCustomizationForm { get; } = new OptionsCustomizationForm();
+        /// <summary>Whether the user may rearrange the items (this layout is fixed as designed).</summary>
+        public bool AllowCustomization { get; set; } = true;
+        public bool AllowCustomizationMenu { get; set; } = true;
+        public OptionsFocus OptionsFocus { get; } = new OptionsFocus();
+        public LayoutOptionsView OptionsView { get; } = new LayoutOptionsView();
         void ISupportInitialize.BeginInit() => initCount++;
         void ISupportInitialize.EndInit() { if (initCount > 0) initCount--; UpdateLayout(); }
         public LayoutControlGroup Root
@@ -160,15 +193,27 @@ namespace DevExpress.XtraLayout
                     if (item.AppearanceItemCaption.Options.UseFont) cap.Font = item.AppearanceItemCaption.Font;
                     if (item.TextLocation == Locations.Top) { cap.Bounds = new Rectangle(r.X, r.Y, r.Width, t.Height); r.Y += t.Height + 3; r.Height -= t.Height + 3; }
                     else { cap.Bounds = new Rectangle(r.X, r.Y, t.Width, Math.Max(t.Height, r.Height)); r.X += t.Width + 5; r.Width -= t.Width + 5; }
+                    if (item is SimpleLabelItem sli) cap.Click += (s, e) => sli.RaiseClick();
                     captions.Add(cap); Controls.Add(cap);
                 }
                 if (item is LayoutControlItem li && li.Control != null)
                 {
+                    if (!li.FillControlToClientArea) r = Align(r, li.Control.Size, li.ControlAlignment);
                     li.Control.Bounds = r;
                     li.Control.Enabled = item.Enabled;
                     li.Control.Visible = item.Visible;
                 }
             }
+        }
+        /// <summary>A control of its own size placed in the item's area by the item's ControlAlignment.</summary>
+        static Rectangle Align(Rectangle area, Size size, ContentAlignment a)
+        {
+            int w = Math.Min(size.Width, area.Width), h = Math.Min(size.Height, area.Height);
+            int x = a == ContentAlignment.TopCenter || a == ContentAlignment.MiddleCenter || a == ContentAlignment.BottomCenter ? area.X + (area.Width - w) / 2
+                : a == ContentAlignment.TopRight || a == ContentAlignment.MiddleRight || a == ContentAlignment.BottomRight ? area.Right - w : area.X;
+            int y = a == ContentAlignment.MiddleLeft || a == ContentAlignment.MiddleCenter || a == ContentAlignment.MiddleRight ? area.Y + (area.Height - h) / 2
+                : a == ContentAlignment.BottomLeft || a == ContentAlignment.BottomCenter || a == ContentAlignment.BottomRight ? area.Bottom - h : area.Y;
+            return new Rectangle(x, y, w, h);
         }
         protected override void OnPaint(PaintEventArgs e)
         {

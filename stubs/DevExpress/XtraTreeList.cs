@@ -61,6 +61,26 @@ namespace DevExpress.XtraTreeList
     }
     public delegate void FocusedNodeChangedEventHandler(object sender, FocusedNodeChangedEventArgs e);
 
+    /// <summary>Raised before the focus moves to Node; a handler that clears CanFocus keeps it where it is.</summary>
+    public class BeforeFocusNodeEventArgs : EventArgs
+    {
+        public BeforeFocusNodeEventArgs(TreeListNode oldNode, TreeListNode node) { OldNode = oldNode; Node = node; }
+        public TreeListNode OldNode { get; }
+        public TreeListNode Node { get; }
+        public bool CanFocus { get; set; } = true;
+    }
+    public delegate void BeforeFocusNodeEventHandler(object sender, BeforeFocusNodeEventArgs e);
+
+    /// <summary>Raised for each pair of nodes compared while the tree sorts by a column; the handler sets Result.</summary>
+    public class CompareNodeValuesEventArgs : EventArgs
+    {
+        public CompareNodeValuesEventArgs(TreeListNode node1, TreeListNode node2) { Node1 = node1; Node2 = node2; }
+        public TreeListNode Node1 { get; }
+        public TreeListNode Node2 { get; }
+        public int Result { get; set; }
+    }
+    public delegate void CompareNodeValuesEventHandler(object sender, CompareNodeValuesEventArgs e);
+
     public class NodeEventArgs : EventArgs
     {
         public NodeEventArgs(TreeListNode node) { Node = node; }
@@ -185,6 +205,10 @@ namespace DevExpress.XtraTreeList
         }
         public event EventHandler Load;
         public event FocusedNodeChangedEventHandler FocusedNodeChanged;
+        public event BeforeFocusNodeEventHandler BeforeFocusNode;
+        /// <summary>Raised when the tree starts to sort its nodes by a sorted column (the stand-in sorts by none).</summary>
+        public event EventHandler StartSorting;
+        public event CompareNodeValuesEventHandler CompareNodeValues;
         public event EventHandler SelectionChanged;
         public event BeforeExpandEventHandler BeforeExpand;
         public event NodeEventHandler AfterExpand;
@@ -219,6 +243,9 @@ namespace DevExpress.XtraTreeList
             set
             {
                 if (focused == value) return;
+                var before = new BeforeFocusNodeEventArgs(focused, value);
+                BeforeFocusNode?.Invoke(this, before);
+                if (!before.CanFocus) { syncing = true; try { View.SelectedNode = focused?.ViewNode; } finally { syncing = false; } return; }
                 var old = focused; focused = value;
                 syncing = true;
                 try { View.SelectedNode = value?.ViewNode; } finally { syncing = false; }

@@ -14,13 +14,29 @@ namespace Microsoft.Office.Interop.Word
     public enum WdExportCreateBookmarks { wdExportCreateNoBookmarks = 0, wdExportCreateHeadingBookmarks = 1, wdExportCreateWordBookmarks = 2 }
     public enum WdSaveFormat { wdFormatDocument = 0, wdFormatTemplate = 1, wdFormatText = 2, wdFormatRTF = 6, wdFormatPDF = 17, wdFormatXMLDocument = 12 }
     public enum WdWindowState { wdWindowStateNormal = 0, wdWindowStateMaximize = 1, wdWindowStateMinimize = 2 }
+    public enum WdAlertLevel { wdAlertsAll = -1, wdAlertsMessageBox = -2, wdAlertsNone = 0 }
+    public enum WdSaveOptions { wdDoNotSaveChanges = 0, wdSaveChanges = -1, wdPromptToSaveChanges = -2 }
+    public enum WdMailMergeMainDocType { wdNotAMergeDocument = -1, wdFormLetters = 0, wdMailingLabels = 1, wdEnvelopes = 2, wdCatalog = 3 }
+    public enum WdOpenFormat { wdOpenFormatAuto = 0 }
+    public enum WdLineSpacing { wdLineSpaceSingle = 0, wdLineSpace1pt5 = 1, wdLineSpaceDouble = 2 }
+    public enum WdMailMergeDestination { wdSendToNewDocument = 0, wdSendToPrinter = 1, wdSendToEmail = 2 }
+    public enum WdFieldType { wdFieldMergeField = 59 }
+    public enum WdWordDialog { wdDialogFilePrint = 88 }
 
     [System.Runtime.InteropServices.ProgId("Word.Application")]
     [System.Runtime.InteropServices.Guid("000209FF-0000-0000-C000-000000000046")]
     public class Application
     {
-        public Application() { Documents = new Documents(); }
+        public Application() { Documents = new Documents(this); }
         public Documents Documents { get; }
+        public WdAlertLevel DisplayAlerts { get; set; } = WdAlertLevel.wdAlertsAll;
+        /// <summary>The document opened or added last that is still open.</summary>
+        public Document ActiveDocument => Documents.Last;
+        public string ActivePrinter { get; set; } = "";
+        public MailingLabel MailingLabel => new MailingLabel(this);
+        /// <summary>The old macro object; its calls are late-bound.</summary>
+        public object WordBasic { get; } = new WordBasic();
+        public Dialog Dialogs(WdWordDialog index) => new Dialog(this, index);
         public string Caption { get; set; } = "Word";
         public WdWindowState WindowState { get; set; }
         public bool Visible { get; set; }
@@ -30,6 +46,17 @@ namespace Microsoft.Office.Interop.Word
     public class Documents : IEnumerable<Document>
     {
         private readonly List<Document> open = new List<Document>();
+        internal readonly Application App;
+        internal Documents(Application app) { App = app; }
+        internal Document Last => open.Count == 0 ? null : open[open.Count - 1];
+        /// <summary>Opens the file (quotes around the name are dropped).</summary>
+        public Document Open(object FileName, object ConfirmConversions = null)
+        {
+            var path = ((string)FileName).Trim('"');
+            var doc = new Document(this, File.ReadAllBytes(path)) { FullName = path };
+            open.Add(doc);
+            return doc;
+        }
         /// <summary>A new document built from the template or document at Template (empty when none).</summary>
         public Document Add(object Template = null)
         {
@@ -50,7 +77,12 @@ namespace Microsoft.Office.Interop.Word
         private readonly Documents owner;
         private byte[] content;
         internal Document(Documents owner, byte[] content) { this.owner = owner; this.content = content; }
-        public string FullName { get; private set; } = "";
+        public string FullName { get; internal set; } = "";
+        public Application Application => owner.App;
+        public Window ActiveWindow { get; } = new Window();
+        public MailMerge MailMerge { get; } = new MailMerge();
+        public Fields Fields { get; } = new Fields();
+        public void PrintOut() { throw new NotSupportedException("Printing a Word document needs Microsoft Word."); }
         /// <summary>The document's bookmarks; this stand-in reads no document structure, so a document made from a file has none.</summary>
         public Bookmarks Bookmarks { get; } = new Bookmarks();
         public void SaveAs2(object FileName, object FileFormat = null)
@@ -88,5 +120,100 @@ namespace Microsoft.Office.Interop.Word
         public string Name { get; }
         /// <summary>Removes the mark; the text it marked stays.</summary>
         public void Delete() => owner.Remove(this);
+    }
+
+    public class MailingLabel
+    {
+        private readonly Application app;
+        internal MailingLabel(Application app) { this.app = app; }
+        public bool DefaultPrintBarCode { get; set; }
+        /// <summary>A new, empty label document.</summary>
+        public Document CreateNewDocumentByID(object LabelID = null) => app.Documents.Add();
+    }
+
+    public class WordBasic
+    {
+        public void MailMergePropagateLabel() { }
+    }
+
+    /// <summary>A built-in dialog; the print dialog is shown with WinForms' PrintDialog.</summary>
+    public class Dialog
+    {
+        private readonly Application app;
+        private readonly WdWordDialog kind;
+        internal Dialog(Application app, WdWordDialog kind) { this.app = app; this.kind = kind; }
+        public int Show(object TimeOut = null)
+        {
+            using (var pd = new System.Windows.Forms.PrintDialog())
+            {
+                var ok = pd.ShowDialog() == System.Windows.Forms.DialogResult.OK;
+                if (ok) app.ActivePrinter = pd.PrinterSettings.PrinterName;
+                return ok ? -1 : 0;
+            }
+        }
+    }
+
+    public class Window
+    {
+        public Selection Selection { get; } = new Selection();
+    }
+
+    public class Range { }
+
+    public class Font
+    {
+        public float Size { get; set; } = 11f;
+    }
+
+    public class ParagraphFormat
+    {
+        public float SpaceBefore { get; set; }
+        public int SpaceBeforeAuto { get; set; }
+        public float SpaceAfter { get; set; }
+        public int SpaceAfterAuto { get; set; }
+        public WdLineSpacing LineSpacingRule { get; set; }
+        public float LineUnitBefore { get; set; }
+        public float LineUnitAfter { get; set; }
+    }
+
+    /// <summary>The insertion point: the paragraphs typed so far.</summary>
+    public class Selection
+    {
+        public Range Range { get; } = new Range();
+        public Font Font { get; } = new Font();
+        public ParagraphFormat ParagraphFormat { get; } = new ParagraphFormat();
+        public int Paragraphs { get; private set; } = 1;
+        public void TypeParagraph() { Paragraphs++; }
+        public void WholeStory() { }
+    }
+
+    public class Field
+    {
+        public WdFieldType Type { get; internal set; }
+        public string Code { get; internal set; }
+    }
+
+    public class Fields : IEnumerable<Field>
+    {
+        private readonly List<Field> list = new List<Field>();
+        public int Count => list.Count;
+        public Field Add(Range Range, object Type = null, object Text = null, object PreserveFormatting = null)
+        {
+            var f = new Field { Type = Type == null ? WdFieldType.wdFieldMergeField : (WdFieldType)Type, Code = Text as string };
+            list.Add(f);
+            return f;
+        }
+        public IEnumerator<Field> GetEnumerator() => list.GetEnumerator();
+        System.Collections.IEnumerator System.Collections.IEnumerable.GetEnumerator() => list.GetEnumerator();
+    }
+
+    public class MailMerge
+    {
+        public WdMailMergeMainDocType MainDocumentType { get; set; } = WdMailMergeMainDocType.wdNotAMergeDocument;
+        public string DataSource { get; private set; }
+        public WdMailMergeDestination Destination { get; set; }
+        public bool SuppressBlankLines { get; set; }
+        public void OpenDataSource(string Name, object Format = null) { DataSource = Name; }
+        public void Execute(object Pause = null) { throw new NotSupportedException("A mail merge needs Microsoft Word."); }
     }
 }

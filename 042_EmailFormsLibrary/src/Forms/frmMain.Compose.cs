@@ -24,7 +24,7 @@ namespace EmailFormsLibrary.Forms
         private ConnectionParameters mCP;
         private EmailLibrary.Email.EmailProviders mProvider;
         private EmailLibrary.Email.EmailSettingTypes mSettingType;
-        private bool mReturnReceipt;
+        private bool mIsGlobal, mReturnReceipt;
         private int mRefType = -1, mRefID;
         private List<FieldCodeHelper> mFieldCodes;
 
@@ -47,8 +47,6 @@ namespace EmailFormsLibrary.Forms
                 AddAttachment(f);
             btnSend.Click += (s, e) => Send();
         }
-
-        private bool mIsGlobal;
 
         /// <summary>The addresses in a recipient list: text split at ; or ,, contacts' email addresses, or a list of either.</summary>
         private static IEnumerable<string> Addresses(object to)

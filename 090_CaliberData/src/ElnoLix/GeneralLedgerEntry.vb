@@ -18,6 +18,8 @@ Public Class GeneralLedgerEntry
         BankRec
         OtherDep
         DepositEntry
+        ' The name the AP classes (035) post invoices under.
+        APInvoice = AP
     End Enum
 
     Private mGLID As Integer

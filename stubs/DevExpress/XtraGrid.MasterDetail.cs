@@ -1,0 +1,74 @@
+// Stand-in for the DevExpress WinForms suite: master-detail of DevExpress.XtraGrid grid views. A master row's
+// detail (the rows of a DataRelation of its DataRow) opens in a window under the grid, shown by the level's
+// template view (GridControl.LevelTree) or a plain grid view; MasterRowExpanded is raised once it is open.
+using System;
+using System.Collections.Generic;
+using System.Data;
+using System.Drawing;
+using System.Linq;
+using System.Windows.Forms;
+
+namespace DevExpress.XtraGrid.Views.Grid
+{
+    public class CustomMasterRowEventArgs : EventArgs
+    {
+        public CustomMasterRowEventArgs(int rowHandle, int relationIndex) { RowHandle = rowHandle; RelationIndex = relationIndex; }
+        public int RowHandle { get; }
+        public int RelationIndex { get; }
+    }
+    public delegate void CustomMasterRowEventHandler(object sender, CustomMasterRowEventArgs e);
+
+    public partial class GridView
+    {
+        readonly Dictionary<Tuple<int, int>, GridView> detailViews = new Dictionary<Tuple<int, int>, GridView>();
+        Form detailWindow;
+        public event CustomMasterRowEventHandler MasterRowExpanded;
+        public event CustomMasterRowEventHandler MasterRowCollapsed;
+
+        DataRelation Relation(int rowHandle, int relationIndex)
+        {
+            DataRow row = GetDataRow(rowHandle);
+            if (row == null || relationIndex < 0 || relationIndex >= row.Table.ChildRelations.Count) return null;
+            return row.Table.ChildRelations[relationIndex];
+        }
+
+        /// <summary>The view that shows an open master row's detail rows; Nothing while it is closed.</summary>
+        public GridView GetDetailView(int rowHandle, int relationIndex)
+        {
+            detailViews.TryGetValue(Tuple.Create(rowHandle, relationIndex), out GridView v);
+            return v;
+        }
+
+        public bool GetMasterRowExpanded(int rowHandle) => detailViews.Keys.Any(k => k.Item1 == rowHandle);
+
+        /// <summary>Opens (or closes) the detail rows of a master row.</summary>
+        public void SetMasterRowExpanded(int rowHandle, int relationIndex, bool expand)
+        {
+            var key = Tuple.Create(rowHandle, relationIndex);
+            if (!expand)
+            {
+                if (!detailViews.Remove(key)) return;
+                detailWindow?.Close();
+                MasterRowCollapsed?.Invoke(this, new CustomMasterRowEventArgs(rowHandle, relationIndex));
+                return;
+            }
+            DataRelation rel = Relation(rowHandle, relationIndex);
+            if (rel == null || detailViews.ContainsKey(key)) return;
+            foreach (var k in detailViews.Keys.ToList()) SetMasterRowExpanded(k.Item1, k.Item2, false);
+            DataTable rows = rel.ChildTable.Clone();
+            foreach (DataRow r in GetDataRow(rowHandle).GetChildRows(rel)) rows.ImportRow(r);
+            var level = GridControl?.LevelTree.Nodes.FirstOrDefault(n => n.RelationName == rel.RelationName);
+            var view = level?.LevelTemplate as GridView ?? new GridView();
+            var grid = new GridControl { Dock = DockStyle.Fill };
+            grid.MainView = view;
+            grid.DataSource = rows;
+            detailWindow = new Form { Text = rel.RelationName, FormBorderStyle = FormBorderStyle.SizableToolWindow, ShowInTaskbar = false, StartPosition = FormStartPosition.Manual, Size = new Size(Math.Max(300, GridControl?.Width ?? 300), 200) };
+            if (GridControl != null) detailWindow.Location = GridControl.PointToScreen(new Point(0, GridControl.Height));
+            detailWindow.Controls.Add(grid);
+            detailWindow.FormClosed += (s, e) => { if (detailViews.Remove(key)) MasterRowCollapsed?.Invoke(this, new CustomMasterRowEventArgs(rowHandle, relationIndex)); };
+            detailViews[key] = view;
+            detailWindow.Show(GridControl?.FindForm());
+            MasterRowExpanded?.Invoke(this, new CustomMasterRowEventArgs(rowHandle, relationIndex));
+        }
+    }
+}

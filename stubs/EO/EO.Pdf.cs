@@ -1,0 +1,268 @@
+// Stand-in for EO.Pdf (PdfDocument, HtmlToPdf, bookmarks, images): the members the project's files call,
+// built on PDFsharp. HTML is laid out as plain text lines, a page at a time.
+using System;
+using System.Collections.Generic;
+using System.Drawing;
+using System.Drawing.Imaging;
+using System.IO;
+using System.Linq;
+using System.Net;
+using System.Text.RegularExpressions;
+using P = PdfSharp.Pdf;
+using PI = PdfSharp.Pdf.IO;
+using PD = PdfSharp.Drawing;
+
+namespace EO.Pdf
+{
+    /// <summary>Licence registration: the stand-in needs none and keeps nothing.</summary>
+    public static class Runtime
+    {
+        public static void AddLicense(string key) { }
+    }
+
+    public enum PdfPageMode { UseNone, UseOutlines, UseThumbs, FullScreen }
+    public enum PdfDestFitMode { None, FitWidth, FitHeight, FitPage }
+
+    /// <summary>Page sizes in inches.</summary>
+    public static class PdfPageSizes
+    {
+        public static SizeF Letter => new SizeF(8.5f, 11f);
+        public static SizeF Legal => new SizeF(8.5f, 14f);
+    }
+
+    public class PdfPage
+    {
+        internal readonly P.PdfPage Page;
+        internal PdfPage(P.PdfPage page) { Page = page; }
+        public PdfContentCollection Contents => new PdfContentCollection(this);
+    }
+
+    public class PdfContentCollection
+    {
+        private readonly PdfPage owner;
+        internal PdfContentCollection(PdfPage owner) { this.owner = owner; }
+        /// <summary>Draws the content on the page.</summary>
+        public void Add(Contents.PdfContent content) { content.Draw(owner.Page); }
+    }
+
+    public class PdfPageCollection
+    {
+        private readonly PdfDocument doc;
+        internal PdfPageCollection(PdfDocument doc) { this.doc = doc; }
+        public int Count => doc.Doc.PageCount;
+        public PdfPage this[int index] => new PdfPage(doc.Doc.Pages[index]);
+        /// <summary>Adds a letter-size page.</summary>
+        public PdfPage Add()
+        {
+            var p = doc.Doc.AddPage();
+            p.Width = PD.XUnit.FromInch(8.5); p.Height = PD.XUnit.FromInch(11);
+            return new PdfPage(p);
+        }
+    }
+
+    public class PdfDestination
+    {
+        public PdfPage Page { get; }
+        public PdfDestFitMode FitMode { get; }
+        public PdfDestination(PdfPage page, PdfDestFitMode mode) { Page = page; FitMode = mode; }
+    }
+
+    public class PdfBookmark
+    {
+        public string Text { get; set; }
+        public PdfDestination Destination { get; set; }
+        public PdfBookmark(string text) { Text = text; }
+    }
+
+    public class PdfBookmarkCollection : List<PdfBookmark> { }
+
+    public class PdfDocument
+    {
+        internal P.PdfDocument Doc;
+        public PdfPageMode PageMode { get; set; }
+        public PdfBookmarkCollection Bookmarks { get; } = new PdfBookmarkCollection();
+        public PdfPageCollection Pages => new PdfPageCollection(this);
+
+        public PdfDocument() { Doc = new P.PdfDocument(); }
+        /// <summary>Opens a PDF file.</summary>
+        public PdfDocument(string fileName) { Doc = PI.PdfReader.Open(fileName, PI.PdfDocumentOpenMode.Import); }
+        public PdfDocument(Stream stream) { Doc = PI.PdfReader.Open(stream, PI.PdfDocumentOpenMode.Import); }
+
+        /// <summary>A new document holding the pages of each document in order.</summary>
+        public static PdfDocument Merge(params PdfDocument[] docs)
+        {
+            var merged = new PdfDocument();
+            foreach (var d in docs)
+            {
+                if (d == null) continue;
+                var src = d.Readable();
+                foreach (var page in src.Pages) merged.Doc.AddPage(page);
+            }
+            return merged;
+        }
+
+        // A document made here can't lend its pages to another until it is read back.
+        private P.PdfDocument Readable()
+        {
+            if (Doc.PageCount == 0 || IsImported) return Doc;
+            var ms = new MemoryStream();
+            WriteTo(ms);
+            ms.Position = 0;
+            return PI.PdfReader.Open(ms, PI.PdfDocumentOpenMode.Import);
+        }
+        private bool IsImported => Doc.IsImported;
+
+        private void WriteTo(Stream s)
+        {
+            var doc = IsImported ? Copy() : Doc;
+            if (doc.PageCount == 0) doc.AddPage();
+            foreach (var b in Bookmarks)
+            {
+                if (b.Destination == null) continue;
+                int i = Doc.Pages.Cast<P.PdfPage>().ToList().IndexOf(b.Destination.Page.Page);
+                doc.Outlines.Add(b.Text, doc.Pages[Math.Max(0, i)]);
+            }
+            if (PageMode == PdfPageMode.UseOutlines) doc.PageMode = P.PdfPageMode.UseOutlines;
+            doc.Save(s, false);
+        }
+
+        private P.PdfDocument Copy()
+        {
+            var d = new P.PdfDocument();
+            foreach (var page in Doc.Pages) d.AddPage(page);
+            // keep the bookmarks pointing at the copied pages
+            for (int i = 0; i < Bookmarks.Count; i++)
+                if (Bookmarks[i].Destination != null)
+                {
+                    int idx = Doc.Pages.Cast<P.PdfPage>().ToList().IndexOf(Bookmarks[i].Destination.Page.Page);
+                    Bookmarks[i].Destination = new PdfDestination(new PdfPage(d.Pages[Math.Max(0, idx)]), Bookmarks[i].Destination.FitMode);
+                }
+            Doc = d;
+            return d;
+        }
+
+        public void Save(string fileName) { using (var fs = File.Create(fileName)) WriteTo(fs); }
+        public void Save(Stream stream) { WriteTo(stream); }
+    }
+
+    public class HtmlToPdfOptions
+    {
+        /// <summary>Page size in inches.</summary>
+        public SizeF PageSize { get; set; } = PdfPageSizes.Letter;
+        /// <summary>Area of the page written on, in inches.</summary>
+        public RectangleF OutputArea { get; set; } = new RectangleF(1f, 1f, 6.5f, 9f);
+        public string HeaderHtmlFormat { get; set; }
+        public string FooterHtmlFormat { get; set; }
+    }
+
+    /// <summary>Converts HTML (a string, a file or a web address) to pages added to a PdfDocument.</summary>
+    public static class HtmlToPdf
+    {
+        public static HtmlToPdfOptions Options { get; set; } = new HtmlToPdfOptions();
+
+        public static void ConvertUrl(string url, PdfDocument doc)
+        {
+            string html;
+            if (File.Exists(url)) html = File.ReadAllText(url);
+            else if (url.StartsWith("file:", StringComparison.OrdinalIgnoreCase)) html = File.ReadAllText(new Uri(url).LocalPath);
+            else using (var wc = new WebClient()) html = wc.DownloadString(url);
+            ConvertHtml(html, doc);
+        }
+
+        public static void ConvertHtml(string html, PdfDocument doc)
+        {
+            var lines = HtmlText.ToLines(html);
+            var header = HtmlText.ToLines(Options.HeaderHtmlFormat).FirstOrDefault();
+            var footer = HtmlText.ToLines(Options.FooterHtmlFormat).FirstOrDefault();
+            var area = Options.OutputArea;
+            var font = new Font(FontFamily.GenericSansSerif, 9f);
+            const int dpi = 150;
+            int perPage;
+            using (var b = new Bitmap(1, 1)) using (var g = Graphics.FromImage(b))
+                perPage = Math.Max(1, (int)(area.Height * 72 / (g.MeasureString("Ag", font).Height * 72 / g.DpiY)));
+            int at = 0;
+            do
+            {
+                var chunk = lines.Skip(at).Take(perPage).ToList();
+                at += perPage;
+                var page = doc.Doc.AddPage();
+                page.Width = PD.XUnit.FromInch(Options.PageSize.Width);
+                page.Height = PD.XUnit.FromInch(Options.PageSize.Height);
+                using (var bmp = new Bitmap((int)(Options.PageSize.Width * dpi), (int)(Options.PageSize.Height * dpi)))
+                {
+                    bmp.SetResolution(dpi, dpi);
+                    using (var g = Graphics.FromImage(bmp))
+                    {
+                        g.Clear(Color.White);
+                        float y = area.Top;
+                        float lh = g.MeasureString("Ag", font).Height / dpi;
+                        if (header != null) g.DrawString(header, font, Brushes.Black, area.Left * dpi, (area.Top - lh * 1.5f) * dpi);
+                        foreach (var l in chunk) { g.DrawString(l, font, Brushes.Black, new RectangleF(area.Left * dpi, y * dpi, area.Width * dpi, lh * dpi)); y += lh; }
+                        if (footer != null) g.DrawString(footer, font, Brushes.Black, area.Left * dpi, (area.Bottom + lh * 0.5f) * dpi);
+                    }
+                    Drawing.PdfImage.DrawBitmap(page, bmp, new RectangleF(0, 0, (float)page.Width.Point, (float)page.Height.Point));
+                }
+            } while (at < lines.Count);
+        }
+    }
+
+    internal static class HtmlText
+    {
+        /// <summary>The text of the HTML as lines: block tags break lines, other tags go, entities are decoded.</summary>
+        public static List<string> ToLines(string html)
+        {
+            if (string.IsNullOrEmpty(html)) return new List<string>();
+            var s = Regex.Replace(html, @"<(script|style|head)[^>]*>.*?</\1>", "", RegexOptions.Singleline | RegexOptions.IgnoreCase);
+            s = Regex.Replace(s, @"[\r\n]+", " ");
+            s = Regex.Replace(s, @"<(br|/p|/div|/tr|/h\d|/li|/table)[^>]*>", "\n", RegexOptions.IgnoreCase);
+            s = Regex.Replace(s, @"</t[dh]>", "\t", RegexOptions.IgnoreCase);
+            s = Regex.Replace(s, @"<[^>]+>", "");
+            s = WebUtility.HtmlDecode(s);
+            return s.Split('\n').Select(l => Regex.Replace(l, @"[ \u00a0]+", " ").Trim()).Where(l => l.Length > 0).ToList();
+        }
+    }
+}
+
+namespace EO.Pdf.Drawing
+{
+    public class PdfImage
+    {
+        public Image Image { get; }
+        public PdfImage(Image image) { Image = image; }
+
+        internal static void DrawBitmap(P.PdfPage page, Image img, RectangleF rectPoints)
+        {
+            var ms = new MemoryStream();
+            img.Save(ms, ImageFormat.Png);
+            ms.Position = 0;
+            using (var gfx = PD.XGraphics.FromPdfPage(page))
+            using (var x = PD.XImage.FromStream(ms))
+                gfx.DrawImage(x, rectPoints.X, rectPoints.Y, rectPoints.Width, rectPoints.Height);
+        }
+    }
+
+    public class PdfMatrix
+    {
+        public float ScaleX { get; private set; } = 1;
+        public float ScaleY { get; private set; } = 1;
+        public void Scale(float x, float y) { ScaleX *= x; ScaleY *= y; }
+    }
+}
+
+namespace EO.Pdf.Contents
+{
+    public abstract class PdfContent
+    {
+        public Drawing.PdfMatrix GfxMatrix { get; } = new Drawing.PdfMatrix();
+        internal abstract void Draw(P.PdfPage page);
+    }
+
+    /// <summary>An image drawn at the page's top left, GfxMatrix giving its size in points.</summary>
+    public class PdfImageContent : PdfContent
+    {
+        public Drawing.PdfImage Image { get; }
+        public PdfImageContent(Drawing.PdfImage image) { Image = image; }
+        internal override void Draw(P.PdfPage page) =>
+            Drawing.PdfImage.DrawBitmap(page, Image.Image, new RectangleF(0, 0, GfxMatrix.ScaleX, GfxMatrix.ScaleY));
+    }
+}
