@@ -205,7 +205,7 @@ Public Class ExistingDelinquencyUnitItem
 		Dim bMultipleCostCenters As Boolean = False
 		' If the load fails or returns no rows, the cost center stays 0 and the flag stays
 		' False.
-		If Globals.DT.SelectFill(strSQL, "ART", ds) Then
+		If Globals.DT.SelectFill(strSQL, "ART", ds, "") Then
 			For Each drT As DataRow In ds.Tables("ART").Rows
 				' This tracks the most recent cost center seen. The multiple flag is set only
 				' when the value changes away from a cost center above zero. For example, rows

@@ -4,6 +4,13 @@ Module Globals
 
 
 
+    ''' <summary>The program's icon (SharedObjects.Globals.Favicon), which the forms read as Globals.Favicon.</summary>
+    Public ReadOnly Property Favicon() As Icon
+        Get
+            Return SharedObjects.Globals.Favicon
+        End Get
+    End Property
+
 #Region "datatable"
 
     Private WithEvents mDT As CaliberData.Data

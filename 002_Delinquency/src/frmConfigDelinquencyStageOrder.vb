@@ -141,7 +141,7 @@ Public Class frmConfigDelinquencyStageOrder
     End Sub
     Private Sub frmConfigDelinquencyStageOrder_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         Try
-            PaintGradient(ClientRectangle, e, Functions.GradientTypes.Vertical)
+            PaintGradient(ClientRectangle, e, ThemeTools.Functions.GradientTypes.Vertical)
         Catch ex As Exception
             Throw
         End Try

@@ -80,7 +80,7 @@ Partial Public Class frmConfigDelinquencyStageOverride
         Dim Obj As ListItem
         Dim DocType As Common_Objects.Template.TemplateTypes
 
-        DocType = DirectCast(Template.TemplateTypes.Letter, Common_Objects.Template.TemplateTypes)
+        DocType = DirectCast(Template.TemplateTypes.Delinquency, Common_Objects.Template.TemplateTypes)
 
         ' "[none]" with ID 0 is always the first entry and the default selection, even when no
         ' templates come back.

@@ -89,10 +89,6 @@ Partial Public Class frmConfigDelinquencyStageOverride
 
  End Sub
 
- Private Sub chkAssessFees_CheckedChanged(sender As Object, e As KeyPressEventArgs) Handles chkAssessFees.CheckedChanged, chkSendLetter.CheckedChanged, chkIncludeCoupon.CheckedChanged, chkSendStatement.CheckedChanged, cboTemplates.SelectedIndexChanged, chkSendStatementOptional.CheckedChanged, chkSendLetterOptional.CheckedChanged, chkStatementHold.CheckedChanged, txtStatementNote.TextChanged, chkSendToAllContactAddressess.CheckedChanged, chkCollateStatementsAndLetters.CheckedChanged
-
- End Sub
-
  ''' <summary>
  ''' Shared handler for the three condition boxes. Each amount box and its next-dues box is enabled
  ''' only while its own condition box is checked.
@@ -132,9 +128,9 @@ Partial Public Class frmConfigDelinquencyStageOverride
    ' Duplicate mode uses the default gradient and every other mode the main-form gradient. The
    ' tab pages below follow the same rule so they match the form.
    If mEditMode = Enums.DelinquencyEditModes.Duplicate Then
-     Functions.PaintGradient(MyBase.ClientRectangle, e)
+     ThemeTools.Functions.PaintGradient(MyBase.ClientRectangle, e)
    Else
-     Functions.PaintGradient(MyBase.ClientRectangle, e, Functions.GradientTypes.frmMain)
+     ThemeTools.Functions.PaintGradient(MyBase.ClientRectangle, e, ThemeTools.Functions.GradientTypes.frmMain)
    End If
 
  End Sub
@@ -142,9 +138,9 @@ Partial Public Class frmConfigDelinquencyStageOverride
  Private Sub tpActions_Paint(sender As Object, e As PaintEventArgs) Handles tpActions.Paint, tpFollowOnActions.Paint, tpOptions.Paint, tpStatementNote.Paint
 
    If mEditMode = Enums.DelinquencyEditModes.Duplicate Then
-     Functions.PaintGradient(CType(sender, Control).ClientRectangle, e)
+     ThemeTools.Functions.PaintGradient(CType(sender, Control).ClientRectangle, e)
    Else
-     Functions.PaintGradient(CType(sender, Control).ClientRectangle, e, Functions.GradientTypes.frmMain)
+     ThemeTools.Functions.PaintGradient(CType(sender, Control).ClientRectangle, e, ThemeTools.Functions.GradientTypes.frmMain)
    End If
  End Sub
 

@@ -70,7 +70,7 @@ Partial Public Class frmDelinquencyStage
         Dim ds As New DataSet
         Dim ErrorString As String = ""
         Dim lstitem As ListItem
-        Dim nTemplateType As Common_Objects.Template.TemplateTypes = Common_Objects.Template.TemplateTypes.DelinquencyInitial
+        Dim nTemplateType As Common_Objects.Template.TemplateTypes = Common_Objects.Template.TemplateTypes.Delinquency
         Dim jsHoldSelect As String = ""
 
         Me.cboTemplates.Items.Clear()

@@ -1,14 +1,6 @@
 Partial Public Class frmDelinquencyStage
     Inherits DevExpress.XtraEditors.XtraForm
 
-    ''' <summary>
-    ''' This handler is shared by the change events of many controls and has an empty body, so those
-    ''' changes trigger nothing here.
-    ''' </summary>
-    Private Sub txtStageName_TextChanged(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles chkDoNotAcceptPayment.CheckedChanged, chkShowOnReports.CheckedChanged, txtStageCode.TextChanged, txtStageName.TextChanged, chkIncludeCoupon.CheckedChanged, chkSendStatement.CheckedChanged, chkSendLetter.CheckedChanged, chkAssessFees.CheckedChanged, nudFollowUp.ValueChanged, nudFollowUp.KeyPress, cboTemplates.SelectedIndexChanged, chkSendLetterOptional.CheckedChanged, chkSendStatementOptional.CheckedChanged, chkManualStage.CheckedChanged, chkStatementHold.CheckedChanged, txtStatementNote.TextChanged, chkNoWebLogin.CheckedChanged, chkOverrrideMailMatrix.CheckedChanged, cboResaleStatus.SelectedIndexChanged, chkAutoClose.CheckedChanged, chkSendToAllContactAddressess.CheckedChanged, chkCollateStatementsAndLetters.CheckedChanged
-
-    End Sub
-
     Private Sub chkAdvanceIf_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkAdvanceIf.CheckedChanged
 
         ' The amount and its next dues option are editable only while the advance condition is

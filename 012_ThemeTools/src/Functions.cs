@@ -37,7 +37,31 @@ namespace ThemeTools
 			
 			ArchitecturalNew,
 			
-			Login
+			Login,
+
+			// Names the architectural forms (062) pass; none has a colour of its own, so each
+			// takes the shared default end colour.
+			BackwardDiagonal,
+			BottomDown,
+			Boxed,
+			GoldenOrange,
+			GreyLine,
+			Horizontal,
+			TripleTheme,
+			Vertical_ToLowerRight,
+			VistaWhite,
+			diagonal_br,
+
+			// Names the delinquency forms (002) pass; they too take the shared default end colour.
+			Blue,
+			Class,
+			DiagonalTopTL,
+			FormBackColor,
+			frmMain,
+			Linear,
+			NewGradient,
+			Normal,
+			Vertical
 		}
 		[DebuggerStepThrough]
 		public static void PaintGradient(System.Drawing.Rectangle rect, ref PaintEventArgs e)

@@ -26,8 +26,8 @@ Public Class frmViewPayment
     Private SQL As String = ""
     Private DT As CaliberData.Data
     Private bmpCheckwCopy As System.Drawing.Bitmap
-    Private bmpCheck As Drawing.Bitmap 'check image
-    Private bmpStub As Drawing.Bitmap 'stub image
+    Private bmpCheck As System.Drawing.Bitmap 'check image
+    Private bmpStub As System.Drawing.Bitmap 'stub image
     Private doc As New System.Drawing.Printing.PrintDocument
     ''' <summary>
     ''' Resolution used by SetResolution and image loading. doc_PrintPage overwrites it when a
@@ -293,7 +293,7 @@ Public Class frmViewPayment
                             End Try
                             ' Centres the stamp. Example: a 2550-wide check and a 600-wide stamp
                             ' put it at x = 975.
-                            gVP.DrawImage(bmpVP, (image.Image.Width - bmpVP.Width) / 2, ((image.Image.Height - bmpVP.Height) / 2))
+                            gVP.DrawImage(bmpVP, CSng((image.Image.Width - bmpVP.Width) / 2), CSng((image.Image.Height - bmpVP.Height) / 2))
                         End If
                     Else
                         curPage.Stub = image
@@ -385,7 +385,7 @@ Public Class frmViewPayment
                             Catch ex As Exception
 
                             End Try
-                            gVP.DrawImage(bmpVP, (image.Image.Width - bmpVP.Width) / 2, ((image.Image.Height - bmpVP.Height) / 2))
+                            gVP.DrawImage(bmpVP, CSng((image.Image.Width - bmpVP.Width) / 2), CSng((image.Image.Height - bmpVP.Height) / 2))
                         End If
                     Else
                         curPage.Stub = image
@@ -534,7 +534,7 @@ Public Class frmViewPayment
 
     Private Sub LoadCheckSettings()
 
-        Dim RS As New Data.DataSet
+        Dim RS As New System.Data.DataSet
         Dim sTemp As String = ""
 
         ' The invoice's client is preferred over the payment's. If several rows come back, the
@@ -562,8 +562,8 @@ Public Class frmViewPayment
 
     Private Sub doc_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
 
-        Dim img As Drawing.Image
-        Dim stubImg As Drawing.Image
+        Dim img As System.Drawing.Image
+        Dim stubImg As System.Drawing.Image
         Dim yCheck As Integer
         Dim yStub1 As Integer = 0
         Dim yStub2 As Integer = 368
@@ -1072,7 +1072,7 @@ Public Class frmViewPayment
                 oParams.Add(curPayment.Amount)
 
                 talbero = New QUAVENO.Integration(apiLoginId, userName, password)
-                talbero.ViewCheck(QUAVENO.Integration.QUAVENOCheckTypes.CheckTransaction, curPayment.PaymentID, bDemoMode, oParams)
+                talbero.ViewCheck(QUAVENO.Integration.QUAVENOCheckTypes.AP, curPayment.PaymentID, bDemoMode, oParams)
             End If
         ElseIf bankType = Enums.AdvancedIntegrationBanks.AllianceAPI Then
 
@@ -1397,7 +1397,7 @@ Public Class frmViewPayment
                     Exit Sub
                 End If
 
-                bankIntegration = BankIntegration.BankIntegrationFactory.GetIntegratedBank(bankIntegrationPartner)
+                bankIntegration = Global.BankIntegration.BankIntegrationFactory.GetIntegratedBank(bankIntegrationPartner)
                 If bankIntegration Is Nothing Then
                     XtraMessageBox.Show("Bank is not configured as an integration partner.", "Bank Configuration Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit Sub

@@ -536,9 +536,9 @@ Public Class Core
     End Sub
 
     Private Sub mGroups_GroupAdded(ByRef g As Common_Objects.Group) Handles mGroups.GroupAdded
-        If g.ParentType = Enums.ParentTypes.Client Then
+        If g.ParentType = ObjectTypes.Client Then
             mClients.AddGroupToClientList(g)
-        ElseIf g.ParentType = Enums.ParentTypes.Group Then
+        ElseIf g.ParentType = ObjectTypes.Group Then
             mGroups.AddGroupToGroupList(g)
         End If
     End Sub

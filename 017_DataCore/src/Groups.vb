@@ -190,7 +190,7 @@ Public Class Groups
     Public Function GetGroupsForClientID(ByVal clientID As Integer) As ArrayList
         Dim Result As New ArrayList
         For Each eg As Group In List
-            If eg.ParentType = OwnerTypes.Client And eg.ParentID = clientID Then
+            If eg.ParentType = ObjectTypes.Client And eg.ParentID = clientID Then
                 Result.Add(eg)
             End If
         Next
@@ -200,9 +200,9 @@ Public Class Groups
     Public Function GetGroupsForGroupID(ByVal groupID As Integer) As ArrayList
         Dim Result As New ArrayList
         For Each eg As Group In List
-            ' Only groups whose ParentType is Root are matched, so client-owned groups with the
+            ' Only groups whose ParentType is Group (a group under a group) are matched, so client-owned groups with the
             ' same ParentID are excluded.
-            If eg.ParentType = OwnerTypes.Root And eg.ParentID = groupID Then
+            If eg.ParentType = ObjectTypes.Group And eg.ParentID = groupID Then
                 Result.Add(eg)
             End If
         Next

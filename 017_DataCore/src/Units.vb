@@ -191,11 +191,26 @@ Public Class Units
             UnitNumber
             Block
             FilingNumber
+            ' Names the report files (089) give these columns.
+            FullAddress = Address
+            UnitAddress = Address
+            UnitAddress1 = Address
+            sun_Addr = Address
+            LotNum = LotNumber
+            UnitLotNumber = LotNumber
+            UnitNum = UnitNumber
+            sun_UnitNumber = UnitNumber
+            ByUnit = UnitNumber
         End Enum
 
         Public Enum SortDirections
             ASC
             DESC
+            ' Names the report files (089) use.
+            Ascending = ASC
+            Descending = DESC
+            sdAsc = ASC
+            sdDesc = DESC
         End Enum
 
         Sub New(ByVal sc As SortColumns, ByVal dir As SortDirections, Optional bSortAddressByStreetNumber As Boolean = False)

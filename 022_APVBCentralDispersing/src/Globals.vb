@@ -386,7 +386,7 @@ End Module
                 If mCustomerID = "NONE" Then
                     Dim sResponse As String = String.Empty
                     sSQL = "EXEC LoadCustomerID "
-                    DT.SelectScalarString(sSQL, sResponse)
+                    DT.SelectScalarString(sSQL, sResponse, "")
                     ' The database keeps the encrypted form written by the setter, so the value
                     ' must be decrypted here.
                     mCustomerID = SharedObjects.Functions.DECRYPT64(sResponse)
@@ -401,7 +401,7 @@ End Module
                 Dim sValue As String = ""
                 sValue = SharedObjects.Functions.ENCRYPT64(mCustomerID)
                 sSQL = "EXEC SaveCustomerID " & AlmeVo.xNullFunctions.sNull(sValue, 1, True)
-                DT.ExecuteSQL(sSQL)
+                DT.ExecuteSQL(sSQL, "")
             End Set
         End Property
         Private mCurUsersEmailAddress As String = ""

@@ -224,7 +224,7 @@ Public Class frmCDAccount
         liAT.Text = ""
         liAT.Value = 0
         strSQL = "EXEC LoadAccountTypes"
-        Call DT.SelectFill(strSQL, "AT", dsAT, , strError)
+        Call DT.SelectFill(strSQL, "AT", dsAT, strError)
 
         For Each dr As DataRow In dsAT.Tables("AT").Rows
             liAT = New ListItem
@@ -302,7 +302,7 @@ Public Class frmCDAccount
         Dim arParams() As System.Data.OleDb.OleDbParameter = dtoParamArray.ToArray(GetType(System.Data.OleDb.OleDbParameter))
 
         Dim dup As Integer = 0
-        Call DT.ExecuteSPScalarInteger("[CheckForGLDuplications]", arParams, dup)
+        Call DT.ExecuteSPScalarInteger("[CheckForGLDuplications]", arParams, dup, "")
 
         If dup > 0 Then
             MsgBox("The specified Account Number already exists, duplicate account numbers are not acceptable.", MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)

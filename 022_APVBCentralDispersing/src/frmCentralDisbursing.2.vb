@@ -32,7 +32,7 @@ Partial Public Class frmCentralDisbursing
         Try
             sSQL = "EXEC GetSettingValue 'CDBatchJE'"
             Dim lResult As Integer = 0
-            DT.SelectScalarInteger(sSQL, lResult)
+            DT.SelectScalarInteger(sSQL, lResult, "")
             ' The Integer converts to Boolean, so any nonzero setting shows the batch JE button
             ' and zero hides it.
             If lResult Then
@@ -60,7 +60,7 @@ Partial Public Class frmCentralDisbursing
         Try
             sSQL = "EXEC GetSettingValue 'CDBatchJE'"
             Dim lResult As Integer = 0
-            DT.SelectScalarInteger(sSQL, lResult)
+            DT.SelectScalarInteger(sSQL, lResult, "")
             If lResult Then
                 tsbBatchJEDX.Visibility = DevExpress.XtraBars.BarItemVisibility.Always
             Else
@@ -169,7 +169,7 @@ Partial Public Class frmCentralDisbursing
                                 With CType(Row.Tag, Account)
                                     If .ACHAccount = True Then
                                         .ACHAccount = False
-                                        .Save()
+                                        .Save("")
                                     End If
                                 End With
                             End If

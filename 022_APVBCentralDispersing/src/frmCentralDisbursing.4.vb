@@ -59,7 +59,7 @@ Partial Public Class frmCentralDisbursing
                 cdPayment = New APBusiness.Models.Payments.Payment
                 Dim ClientAccount = functionsBusiness.LoadClientAccounts(helper) _
                   .FirstOrDefault(Function(t)
-                                    Return t.AccountID = APC.ClientAccountID
+                                    Return t.AccountID = APC.Client.APGLAccountID
                                   End Function)
                 cdPayment.CentralDisburmentApplied = True
                 cdPayment.APBasis = Enums.AccountingBasis.Cash

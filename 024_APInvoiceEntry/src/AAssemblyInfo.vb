@@ -16,7 +16,6 @@ Imports System.Runtime.InteropServices
 
 'assembly assemblyversion is overriden by command line parameter
 
-<Assembly: AssemblyKeyFile("..\..\Caliber.Global.Dev\CaliberSS.snk")> 
 
 <Assembly: ComVisible(False)>
 <Assembly: AssemblyTitle("Invoice Entry")> 

@@ -88,4 +88,15 @@ Module Globals
     Public DivisionNodeBackColor As System.Drawing.Color = Drawing.Color.Green
     Public gUserSettingsPath As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + "\Caliber" & "\"
     Public gPrimaryAppPath As String = Application.StartupPath & "\"
+
+    ' The shared helpers the forms call through this module.
+    Public Function MessageBox_THREADSAFE(owner As Control, message As String, Optional title As String = "Information", Optional buttons As MessageBoxButtons = MessageBoxButtons.OK, Optional icon As MessageBoxIcon = MessageBoxIcon.Information) As DialogResult
+        Return Common_Objects.Globals.MessageBox_THREADSAFE(owner, message, title, buttons, icon)
+    End Function
+
+    Public ReadOnly Property Favicon As System.Drawing.Icon
+        Get
+            Return SharedObjects.Globals.Favicon
+        End Get
+    End Property
 End Module

@@ -38,7 +38,7 @@ Public Class InvoiceEntryComboBox
         MethodTimeLogger.Enter(
         AP.New_Invoice_Entry, True
     )
-        Dim StopWatch = Stopwatch.StartNew
+        Dim StopWatch = System.Diagnostics.Stopwatch.StartNew
 
         Try
             ' Down opens the list instead of stepping to the next item. The key is marked
@@ -65,7 +65,7 @@ Public Class InvoiceEntryComboBox
         MethodTimeLogger.Enter(
       AP.New_Invoice_Entry, True, cmb, Index
   )
-        Dim StopWatch = Stopwatch.StartNew
+        Dim StopWatch = System.Diagnostics.Stopwatch.StartNew
         Try
             ' Off the UI thread, the call re-enters itself on the UI thread through Invoke and
             ' waits for it to finish.
@@ -93,7 +93,7 @@ Public Class InvoiceEntryComboBox
         MethodTimeLogger.Enter(
         AP.New_Invoice_Entry, True, sender, e
     )
-        Dim StopWatch = Stopwatch.StartNew
+        Dim StopWatch = System.Diagnostics.Stopwatch.StartNew
         Try
             Dim DidFindCharacter As Boolean = False
 
@@ -220,7 +220,7 @@ Public Class InvoiceEntryComboBox
         MethodTimeLogger.Enter(
         AP.New_Invoice_Entry, True, sender, e
     )
-        Dim StopWatch = Stopwatch.StartNew
+        Dim StopWatch = System.Diagnostics.Stopwatch.StartNew
         Try
             ' The next time focus arrives, a fresh search starts, seeded from the text then
             ' shown.

@@ -17,7 +17,7 @@ Public Class InvoiceEntryGridLookup
         MethodTimeLogger.Enter(
         AP.New_Invoice_Entry, True, sender, e
     )
-        Dim StopWatch = Stopwatch.StartNew
+        Dim StopWatch = System.Diagnostics.Stopwatch.StartNew
         Try
             RaiseEvent SelectedIndexChanged(sender, e)
         Catch ex As Exception

@@ -54,6 +54,6 @@ Public Class frmEditDocument
     End Sub
 
     Private Sub frmEditDocument_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
-        Functions.PaintGradient(Me.ClientRectangle, e)
+        ThemeTools.Functions.PaintGradient(Me.ClientRectangle, e)
     End Sub
 End Class

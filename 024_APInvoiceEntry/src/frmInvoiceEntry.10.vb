@@ -16,7 +16,7 @@ Partial Public Class frmInvoiceEntry
     Private Sub LoadPaymentWorkflowDefinitionLocal(ByVal ldt As Data, ByRef c As Common_Objects.Client, ByVal iClientID As Integer, Optional InvoiceID As Integer = 0)
 
 
-        Dim stopWatch = Stopwatch.StartNew()
+        Dim stopWatch = System.Diagnostics.Stopwatch.StartNew()
 
         MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "AP.New Invoice Entry", New Object() {ldt, c, iClientID, InvoiceID}, False)
 
@@ -303,7 +303,7 @@ Partial Public Class frmInvoiceEntry
 
         MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "AP.New Invoice Entry", New Object() {sender, LoadThreaded}, False)
 
-        Dim stopwatch = Stopwatch.StartNew()
+        Dim stopwatch = System.Diagnostics.Stopwatch.StartNew()
         Try
 
         Catch ex As Exception

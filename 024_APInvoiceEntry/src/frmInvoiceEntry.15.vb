@@ -30,7 +30,7 @@ Partial Public Class frmInvoiceEntry
 
             ' This runs before any field is copied. An exception raised here is caught below,
             ' logged, and passed back through erMsg.
-            Call New Caliber.AP.BLL.APValidate(DT).ValidateAPInvoiceModifiedBy(Me.curInvoice.InvoiceID,
+            Call New Telmevia.AP.BLL.APValidate(DT).ValidateAPInvoiceModifiedBy(Me.curInvoice.InvoiceID,
                Me.curInvoice.LastModified)
 
             Dim bCreatePayment As Boolean = False

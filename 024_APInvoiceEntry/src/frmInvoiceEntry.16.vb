@@ -45,7 +45,7 @@ Partial Public Class frmInvoiceEntry
             ' Any other value skips them all.
             e = "EXEC LoadSetting 'ValidateAPDates'"
             Dim sDateOnlyValid As String = ""
-            Globals.DT.SelectScalarString(e, sDateOnlyValid)
+            Globals.DT.SelectScalarString(e, sDateOnlyValid, "")
 
             If sDateOnlyValid = "" Then
 
@@ -267,10 +267,10 @@ Partial Public Class frmInvoiceEntry
                     ' The vendor cast cannot meet Nothing here. With the vendor option checked and
                     ' no refund, the earlier vendor check has already returned when no vendor is
                     ' selected.
-                    ddparameters.Add(BuildParam(OleDb.OleDbType.Integer, DirectCast(GetInvoiceEntryComboBoxSelectedItemTHREADSAFE(cboVendors), APClasses.InvoiceEntry.Vendor).Id, "@VendorID", ParameterDirection.Input, 0))
-                    ddparameters.Add(BuildParam(OleDb.OleDbType.VarChar, curInvNo, "@InvoiceNumber", ParameterDirection.Input, 50))
-                    ddparameters.Add(BuildParam(OleDb.OleDbType.Integer, curInvoice.InvoiceID, "@CurInvoiceID", ParameterDirection.Input, 0))
-                    ddparameters.Add(BuildParam(OleDb.OleDbType.Integer, curInvoice.ClientID, "@CurInvoiceClientID", ParameterDirection.Input, 0))
+                    ddparameters.Add(AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, DirectCast(GetInvoiceEntryComboBoxSelectedItemTHREADSAFE(cboVendors), APClasses.InvoiceEntry.Vendor).Id, "@VendorID", ParameterDirection.Input, 0))
+                    ddparameters.Add(AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.VarChar, curInvNo, "@InvoiceNumber", ParameterDirection.Input, 50))
+                    ddparameters.Add(AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, curInvoice.InvoiceID, "@CurInvoiceID", ParameterDirection.Input, 0))
+                    ddparameters.Add(AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, curInvoice.ClientID, "@CurInvoiceClientID", ParameterDirection.Input, 0))
                     Dim iDuplicateInvoiceNumbers As Integer = 0
                     Dim curParam() As OleDb.OleDbParameter = ddparameters.ToArray(GetType(OleDb.OleDbParameter))
                     ' A failed lookup only shows eMsg. The count stays 0, so no duplicate prompt
@@ -393,7 +393,7 @@ Partial Public Class frmInvoiceEntry
                         ' grid's display text against arGLExpense. With several matches the last
                         ' one wins. If no text matches, the query stays unchanged and the check
                         ' below rejects the row.
-                        If DT.SelectScalarInteger(e, tempExpenseClientIDTHREADSAFE) = True Then
+                        If DT.SelectScalarInteger(e, tempExpenseClientIDTHREADSAFE, "") = True Then
                             If Not tempExpenseClientIDTHREADSAFE = tempClientIDTHREADSAFE Then
                                 Dim tempGLAccountName As String = ""
                                 tempGLAccountName = gvILIS.GetRowCellDisplayText(row, gvILIS.Columns("Expense GL Account"))
@@ -408,7 +408,7 @@ Partial Public Class frmInvoiceEntry
 
                         ' Runs the possibly updated query again. The row fails only if the account
                         ' still belongs to a client other than the one selected.
-                        If DT.SelectScalarInteger(e, tempExpenseClientIDTHREADSAFE) = True Then
+                        If DT.SelectScalarInteger(e, tempExpenseClientIDTHREADSAFE, "") = True Then
                             If Not tempExpenseClientIDTHREADSAFE = tempClientIDTHREADSAFE Then
                                 MessageBox_THREADSAFE(Me, "There is an issue with one of the line item expense GL accounts, please reset the account and save again.", "Validation Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 FocusControl_THREADSAFE(dgILIS)

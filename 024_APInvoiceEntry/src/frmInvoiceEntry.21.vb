@@ -183,8 +183,8 @@ Partial Public Class frmInvoiceEntry
             LoggingService.MethodTimeLogger.Log(System.Reflection.MethodBase.GetCurrentMethod(), swMethod.ElapsedMilliseconds, "AP.New Invoice Entry")
         End Try
     End Sub
-    Private Delegate Function DEL_GetControlSize(Ctl As Control) As Drawing.Size
-    Private Function GetControlSize_THREADSAFE(Ctl As Control) As Drawing.Size
+    Private Delegate Function DEL_GetControlSize(Ctl As Control) As System.Drawing.Size
+    Private Function GetControlSize_THREADSAFE(Ctl As Control) As System.Drawing.Size
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "AP.New Invoice Entry", New Object() {Ctl}, False)
         Dim swMethod As Stopwatch = Stopwatch.StartNew()
         Try
@@ -205,8 +205,8 @@ Partial Public Class frmInvoiceEntry
         End Try
     End Function
 
-    Private Delegate Function DEL_GetControllocation(Ctl As Control) As Drawing.Point
-    Private Function GetControllocation_THREADSAFE(Ctl As Control) As Drawing.Point
+    Private Delegate Function DEL_GetControllocation(Ctl As Control) As System.Drawing.Point
+    Private Function GetControllocation_THREADSAFE(Ctl As Control) As System.Drawing.Point
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "AP.New Invoice Entry", New Object() {Ctl}, False)
         Dim swMethod As Stopwatch = Stopwatch.StartNew()
         Try

@@ -28,7 +28,7 @@ Partial Public Class frmInvoiceEntry
 
         ' Elapsed time is logged in the Finally block, so it is recorded when the handler fails or
         ' exits early as well.
-        Dim stopWatch = Stopwatch.StartNew
+        Dim stopWatch = System.Diagnostics.Stopwatch.StartNew
 
         Try
             For Each curColumn As DevExpress.XtraGrid.Columns.GridColumn In gvILIS.Columns
@@ -66,7 +66,7 @@ Partial Public Class frmInvoiceEntry
         New Object() {sender, e},
         False)
 
-        Dim stopWatch = Stopwatch.StartNew
+        Dim stopWatch = System.Diagnostics.Stopwatch.StartNew
 
         Try
             ' A negative handle means the new-item row or no valid row. mbEmptyRowCount counts
@@ -112,7 +112,7 @@ Partial Public Class frmInvoiceEntry
         New Object() {sender, e},
         False)
 
-        Dim stopWatch = Stopwatch.StartNew
+        Dim stopWatch = System.Diagnostics.Stopwatch.StartNew
 
         Try
             Try
@@ -166,7 +166,7 @@ Partial Public Class frmInvoiceEntry
         New Object() {sender, e},
         False)
 
-        Dim stopWatch = Stopwatch.StartNew
+        Dim stopWatch = System.Diagnostics.Stopwatch.StartNew
 
         Try
             ' Only the Search column opens the dialog; clicks on other cells just run FsThemeFix.
@@ -219,7 +219,7 @@ Partial Public Class frmInvoiceEntry
         New Object() {sender, e},
         False)
 
-        Dim stopWatch = Stopwatch.StartNew
+        Dim stopWatch = System.Diagnostics.Stopwatch.StartNew
 
         Try
             Try
@@ -342,7 +342,7 @@ Partial Public Class frmInvoiceEntry
         New Object() {sender, e},
         False)
 
-        Dim stopWatch = Stopwatch.StartNew
+        Dim stopWatch = System.Diagnostics.Stopwatch.StartNew
 
         Try
             If cboBankGLAccounts.SelectedItem IsNot Nothing Then
@@ -406,7 +406,7 @@ Partial Public Class frmInvoiceEntry
         New Object() {sender, e},
         False)
 
-        Dim stopWatch = Stopwatch.StartNew
+        Dim stopWatch = System.Diagnostics.Stopwatch.StartNew
 
         Try
             bSwitching = True
@@ -460,7 +460,7 @@ Partial Public Class frmInvoiceEntry
         New Object() {sender, e},
         False)
 
-        Dim stopWatch = Stopwatch.StartNew
+        Dim stopWatch = System.Diagnostics.Stopwatch.StartNew
 
         Try
             ' Same swap for the vendor controls, using offset 3 rather than 4.
@@ -511,7 +511,7 @@ Partial Public Class frmInvoiceEntry
         New Object() {sender, e},
         False)
 
-        Dim stopWatch = Stopwatch.StartNew
+        Dim stopWatch = System.Diagnostics.Stopwatch.StartNew
 
         Try
             ' Skipped entirely while line items are being loaded. bIsLoading is restored to its

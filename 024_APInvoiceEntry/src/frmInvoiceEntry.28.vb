@@ -82,7 +82,7 @@ Partial Public Class frmInvoiceEntry
                 Exit Sub
             Else
                 Try
-                    Dim apValidate = New Caliber.AP.BLL.APValidate(DT)
+                    Dim apValidate = New Telmevia.AP.BLL.APValidate(DT)
                     Dim paymentSelected As Integer = TryCast(cboPaymentMethods.SelectedItem, ListItem).Value
                     Dim paytype As PaymentTypes? = CType(paymentSelected, PaymentTypes)
                     apValidate.ValidateIsPaymentTBD(paytype.Value)

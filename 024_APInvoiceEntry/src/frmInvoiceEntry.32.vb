@@ -158,7 +158,7 @@ Partial Public Class frmInvoiceEntry
                 ' And evaluates every operand, so curInvoice must already be set even when no
                 ' client is chosen.
                 If cboClients.SelectedItem IsNot Nothing And Me.curInvoice.InvoiceID = 0 And iItemCount = 0 Then
-                    dsResults = New Data.DataSet
+                    dsResults = New System.Data.DataSet
                     strError = ""
 
                     strSQL = ""

@@ -23,10 +23,8 @@ Imports LoggingService
 Imports MCBClasses
 Imports Serilog
 Imports SharedObjects
-Imports StaticObjects.Classes
 Imports DevExpress.XtraGrid.Columns
 Imports DevExpress.XtraGrid.Views.Base
-Imports Common_Objects = CommonObjects.Common_Objects
 Imports AP___Invoice_Entry.SelectorDataAccess
 Imports AP___Invoice_Entry.APGetSimpleDataAccess
 Imports AP.CommonCodeAp

@@ -183,10 +183,10 @@ Partial Public Class frmInvoiceEntry
 #End Region
 #Region "Adding Notes"
     Private Sub bbiNewNote_Click(sender As Object, e As EventArgs) Handles bbiNewNote.ItemClick
-        Dim Note As New CommonClasses.Note(New CaliberData.ConnectionParameters(Global.Globals.DT.ConnectionString, Global.Globals.DT.URL, Global.Globals.DT.ConnectionType, SharedObjects.Globals.gUsr))
+        Dim Note As New CommonClasses.Note(New CaliberData.ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr))
         Note.Type = AlmeVo.Enums.NoteTypes.Miscellaneous
-        Note.AuthorID = Global.Globals.DT.GetUsr.RefID
-        Note.Author = Global.Globals.DT.GetUsr.FirstName & " " & Global.Globals.DT.GetUsr.LastName
+        Note.AuthorID = Globals.DT.GetUsr.RefID
+        Note.Author = Globals.DT.GetUsr.FirstName & " " & Globals.DT.GetUsr.LastName
         Note.NoteDate = Date.Now.ToShortDateString & " " & Now.ToShortTimeString
         Note.BoardMembersOK = False
         Note.InternalViewOnly = True

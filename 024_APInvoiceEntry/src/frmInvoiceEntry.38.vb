@@ -99,43 +99,26 @@ Partial Public Class frmInvoiceEntry
     Private Delegate Sub DEL_SetupLookupComboBox(cbo As InvoiceEntryGridLookup, records As List(Of Object),
                                                     columnVisible As String, columnValue As String)
 
-    Public Delegate Function DEL_GetGridLookupComboBoxItems(ByVal ccmb As InvoiceEntryGridLookup) As List(Of Object)
 
     Public Delegate Sub DEL_ClearComboBox(ByVal ccmb As ControlsLib.BMComboBox)
 
-    Public Delegate Sub DEL_SetComboBoxSelectedIndex(ByVal cmb As ControlsLib.BMComboBox, ByVal index As Integer)
 
-    Public Delegate Sub DEL_SetComboBoxSelectedItem(ByVal cmb As Object, ByVal item As Object)
 
     Public Delegate Sub DEL_SetComboBoxText(ByVal cmb As ControlsLib.BMComboBox, ByVal txt As String)
 
-    Public Delegate Sub DEL_AddItemAndSelectToComboBox(ByVal cmb As ControlsLib.BMComboBox, ByVal str As String)
 
-    Public Delegate Sub DEL_AddObjectToComboBox(ByVal cmb As Object, ByVal item As Object)
 
-    Public Delegate Function DEL_GetComboBox(ByVal ccmb As Object) As Object
 
-    Public Delegate Function DEL_GetComboBoxSelectedItem(ByVal ccmb As Object) As Object
 
-    Public Delegate Function DEL_GetInvoiceEntryComboBoxSelectedItem(ByVal ccmb As Object) As Object
 
-    Public Delegate Sub DEL_SetInvoiceEntryComboBoxSelectedIndex(ByVal ccmb As Object, ByVal Index As Integer)
 
-    Public Delegate Sub DEL_SetInvoiceEntryComboBoxSelectedItem(ByVal ccmb As Object, ByVal item As Object)
 
-    Public Delegate Function DEL_GetControlSelectedItem(ByVal ctl As InvoiceEntryComboBox) As Object
 
-    Public Delegate Function DEL_GetComboBoxItems(ByVal ccmb As InvoiceEntryComboBox) _
-        As ControlsLib.ObservableRangeCollection(Of Object)
 
-    Public Delegate Function DEL_GetBMComboBoxItems(ByVal ccmb As ControlsLib.BMComboBox) _
-        As ControlsLib.ObservableRangeCollection(Of Object)
 
     Public Delegate Function DEL_GetComboItemCount(ByVal cmb As ControlsLib.BMComboBox) As Integer
 
-    Public Delegate Function DEL_GetInvoiceEntryComboBoxItem(ByVal ccmb As Object, ByVal index As Integer) As Object
 
-    Public Delegate Function DEL_GetInvoiceEntryComboBoxItemCount(ByVal ccmb As Object) As Integer
 
     Public Delegate Function DEL_GetComboBoxSelectedIndex(ByVal ccmb As ControlsLib.BMComboBox) As Integer
 
@@ -143,9 +126,7 @@ Partial Public Class frmInvoiceEntry
 
 #Region " DatepickerInvoice Delegate Defs "
 
-    Public Delegate Function DEL_GetDTPValue(ByVal dtp As ControlsLib.BMDatePickerInvoice) As Date
 
-    Public Delegate Sub DEL_SetDTPValue(ByVal dtp As ControlsLib.BMDatePickerInvoice, ByVal value As Date)
 
     Public Delegate Function DEL_ValidateDTPInput(ByVal dtp As ControlsLib.BMDatePickerInvoice) As Boolean
 
@@ -153,7 +134,6 @@ Partial Public Class frmInvoiceEntry
 
 #Region " DataGrid Delegate Defs "
 
-    Private Delegate Sub DEL_SetDGDataSource(ByVal dg As DevExpress.XtraGrid.GridControl, ByVal dt As DataTable)
 
     Public Delegate Sub DEL_ClearDGRowsThreadSafe(ByVal dg As ControlsLib.BMDataGridView)
 
@@ -162,8 +142,6 @@ Partial Public Class frmInvoiceEntry
                                               ByVal rowIndex As Integer, ByVal colName As String)
     Public Delegate Sub DEL_SetDGCellRowCellValue(ByVal dg As DevExpress.XtraGrid.GridControl,
                                                   ByVal rowIndex As Integer, ByVal colName As String, ByVal value As Object)
-    Public Delegate Sub DEL_SetDataGridCellValue(ByVal dg As DevExpress.XtraGrid.GridControl,
-                                                           ByVal rowIndex As Integer, ByVal colIndex As Integer, ByVal value As String)
     Public Delegate Sub DEL_AddDGRowsThreadSafe(ByVal dg As DevExpress.XtraGrid.GridControl, ByVal dgr As DataGridViewRow)
     Public Delegate Sub DEL_ClearDGCellItems(ByVal dg As DevExpress.XtraGrid.GridControl, ByVal dgc As DataGridViewComboBoxCell)
     Public Delegate Sub DEL_AddDGCellComboItem(ByVal dg As DevExpress.XtraGrid.GridControl,
@@ -181,10 +159,7 @@ Partial Public Class frmInvoiceEntry
     Public Delegate Sub DEL_SetDGColumnvisible(ByVal dg As DevExpress.XtraGrid.GridControl, ByVal colname As String,
                                                 ByVal bvisible As Boolean)
 
-    Public Delegate Sub DEL_SetDataGridColumnWidth(ByVal dg As DevExpress.XtraGrid.GridControl,
-                                                  ByVal dgc As DevExpress.XtraGrid.Columns.GridColumn, ByVal wid As Integer)
 
-    Public Delegate Sub DEL_SetDGReadOnly(ByVal dg As DevExpress.XtraGrid.GridControl, ByVal bReadOnly As Boolean)
 
     Public Delegate Function DEL_GetDGRow(ByVal dg As DevExpress.XtraGrid.GridControl, ByVal index As Integer) As Object
     Public Delegate Function DEL_GetDGRows(ByVal dg As System.Windows.Forms.DataGridView) As DataGridViewRowCollection
@@ -209,26 +184,15 @@ Partial Public Class frmInvoiceEntry
 #End Region ' Checkbox Delegate Defs
 
 #Region " Textbox Delegate Defs "
-    Public Delegate Function DEL_GetTextBoxText(ByVal txtbox As ControlsLib.DJTextBox) As String
-    Public Delegate Sub DEL_SetTextBoxText(ByVal txtbox As ControlsLib.DJTextBox, ByVal txt As String)
-    Public Delegate Function DEL_GetMLTextBoxText(ByVal txtbox As ControlsLib.BMMultiLineTextBox) As String
-    Public Delegate Sub DEL_SetMLTextBoxText(ByVal txtbox As ControlsLib.BMMultiLineTextBox, ByVal txt As String)
-    Public Delegate Sub DEL_SetMLTextBoxReadOnly(ByVal txt As ControlsLib.BMMultiLineTextBox, ByVal bReadOnly As Boolean)
-    Public Delegate Sub DEL_SetTextBoxReadOnly(ByVal txt As ControlsLib.DJTextBox, ByVal bReadOnly As Boolean)
 #End Region ' Textbox Delegate Defs
 
-    Public Delegate Sub DEL_UpdatePanel(ByVal pnl As Panel)
     Public Delegate Sub DEL_ClearGridBox(ByVal ccmb As InvoiceEntryGridLookup)
 
     Public Delegate Function DEL_GetRadioButtonValue(ByVal rdo As RadioButton) As Boolean
 
-    Public Delegate Function DEL_GetControlSize(ByVal ctl As Control) As Size
 
-    Public Delegate Function DEL_GetControllocation(ByVal ctl As Control) As Point
 
-    Public Delegate Function DEL_GetControlEnable(ByVal ctl As Control) As Boolean
 
-    Public Delegate Function DEL_GetLabelText(ByVal lbl As DevExpress.XtraEditors.LabelControl) As String
 
     Public Delegate Sub DEL_SetToolstripItemEnable(ByVal ts As DevExpress.XtraBars.Bar, ByVal tsi As DevExpress.XtraBars.BarButtonItem,
                                                    ByVal bEnabled As Boolean)

@@ -119,7 +119,7 @@ Partial Public Class frmInvoiceEntry
             Select Case curInvoice.PayeeType
                 Case Enums.ObjectTypes.Vendor
                     rVendor.Checked = True
-                    For Each vend As Vendor In cboVendors.Items
+                    For Each vend As APClasses.InvoiceEntry.Vendor In cboVendors.Items
                         If vend.Id = curInvoice.PayeeID Then
                             SetInvoiceEntryComboBoxSelectedItem_THREADSAFE(cboVendors, vend)
                             Exit For
@@ -137,7 +137,7 @@ Partial Public Class frmInvoiceEntry
                 Case Enums.ObjectTypes.OtherPayee
                     rdoOtherPayee.Checked = True
                     LoadAllPaymentMethods()
-                    For Each item In cboOtherPayees.Items
+                    For Each item As Object In cboOtherPayees.Items
                         If TypeOf item Is Payee AndAlso CType(item, Payee).PayeeID = curInvoice.PayeeID Then
                             SetInvoiceEntryComboBoxSelectedItem_THREADSAFE(cboOtherPayees, item)
                             Exit For

@@ -31,14 +31,14 @@ Partial Public Class frmTiffViewer
                         ' height: 300 wide by 598 high.
                         If imageHeight / pnlImage.Height > imageWidth / pnlImage.Width Then
                             'Sets image height to fit in view and adjusts image width so view is filled
-                            newImage = New Bitmap(Pages(currentPage).Page.Clone, imageWidth / imageHeight * pnlImage.Height * Convert.ToDouble(zoomValues(zoom)), Convert.ToInt32(pnlImage.Height * zoomValues(zoom) - 2))
+                            newImage = New Bitmap(Pages(currentPage).Page.Clone, CInt(imageWidth / imageHeight * pnlImage.Height * Convert.ToDouble(zoomValues(zoom))), Convert.ToInt32(pnlImage.Height * zoomValues(zoom) - 2))
                             ' Centres the image across the width. Math.Max pins it to the left
                             ' edge when it is wider than the panel, so it stays reachable by
                             ' scrolling.
                             pbMain.Location = New Point(Math.Max(0, CInt((pnlImage.Width - newImage.Width) / 2)), 0)
                         Else
                             'Sets image width to fit in view and adjusts image height so view is filled
-                            newImage = New Bitmap(Pages(currentPage).Page.Clone, Convert.ToInt32(pnlImage.Width * zoomValues(zoom) - 2), imageHeight / imageWidth * pnlImage.Width * Convert.ToDouble(zoomValues(zoom)))
+                            newImage = New Bitmap(Pages(currentPage).Page.Clone, Convert.ToInt32(pnlImage.Width * zoomValues(zoom) - 2), CInt(imageHeight / imageWidth * pnlImage.Width * Convert.ToDouble(zoomValues(zoom))))
                             pbMain.Location = New Point(0, Math.Max(0, CInt((pnlImage.Height - newImage.Height) / 2)))
                         End If
 

@@ -235,7 +235,7 @@ namespace CalveNix {
             // 
             // objectDataSource1
             // 
-            this.objectDataSource1.DataSource = typeof(SELLATECClasses.LetterCounts);
+            this.objectDataSource1.DataSource = typeof(MCBClasses.LetterCounts);
             this.objectDataSource1.Name = "objectDataSource1";
             // 
             // LettersReport

@@ -1,5 +1,5 @@
 using DevExpress.XtraReports.UI;
-using SELLATECClasses;
+using MCBClasses;
 using System.Collections.Generic;
 
 namespace CalveNix {

@@ -4,7 +4,7 @@ using System.Windows.Forms;
 using CaliberData;
 using SharedObjects;
 using MCBClasses.MCBCharges;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 
 namespace CalveNix;
 

@@ -239,7 +239,7 @@ namespace CalveNix
         private void LoadExpenseGlAccounts()
         {
             var errMsg = string.Empty;
-            var clientsDataTable = Functions.BuildIdIdListDatatable(mSelectedClients);
+            var clientsDataTable = SharedObjects.Functions.BuildIdIdListDatatable(mSelectedClients);
             var inputDataTablesDic = new Dictionary<string, DataTable>
             {
                 { "@ClientIDs", clientsDataTable },
@@ -266,7 +266,7 @@ namespace CalveNix
         private void LoadCostCenters()
         {
             var errMsg = string.Empty;
-            var clientsDataTable = Functions.BuildIdIdListDatatable(mSelectedClients);
+            var clientsDataTable = SharedObjects.Functions.BuildIdIdListDatatable(mSelectedClients);
             var inputDataTablesDic = new Dictionary<string, DataTable>
             {
                 { "@ClientIDs", clientsDataTable },
@@ -295,7 +295,7 @@ namespace CalveNix
             {
                  BuildParam.BuildParam(OleDbType.Integer, mBillingItemTemplate.BillingItemID, "@BillingItemTemplateId", ParameterDirection.Input),
             }.ToArray(typeof(OleDbParameter));
-            var clientsDataTable = Functions.BuildIdIdListDatatable(mSelectedClients);
+            var clientsDataTable = SharedObjects.Functions.BuildIdIdListDatatable(mSelectedClients);
             var inputDataTablesDic = new Dictionary<string, DataTable>
             {
                 { "@ClientIDs", clientsDataTable },

@@ -1438,7 +1438,7 @@ namespace CalveNix
                         t.PostingCodeID = dr.FieldOrDefault<int>("PostingCodeID");
                         t.PostingDate = postingdate;
                         t.RefundInvoiceID = nInv.InvoiceID;
-                        t.Source = AlmeVo.Enums.TransactionSources.Invoice;
+                        t.Source = AlmeVo.Enums.TransactionSources.INVOICE;
                         t.TAcctID = dr.FieldOrDefault<int>("TAcctID");
                         // The billed client is carried as a negative unit account id. For example,
                         // ClientID 42 becomes -42.
@@ -1778,7 +1778,7 @@ namespace CalveNix
                     t.PostingCodeID = dr.FieldOrDefault<int>("PostingCodeID");
                     t.PostingDate = postingdate;
                     t.RefundInvoiceID = invoice.InvoiceID;
-                    t.Source = AlmeVo.Enums.TransactionSources.Invoice;
+                    t.Source = AlmeVo.Enums.TransactionSources.INVOICE;
                     t.TAcctID = dr.FieldOrDefault<int>("TAcctID");
                     t.UnitAccountID = dr.FieldOrDefault<int>("ClientID") * -1;
                     t.TempIndex = dr.FieldOrDefault<int>("TempIndex");
@@ -1961,7 +1961,7 @@ namespace CalveNix
                         t.PostingCodeID = dr.FieldOrDefault<int>("PostingCodeID");
                         t.PostingDate = postingdate;
                         t.RefundInvoiceID = nInv.InvoiceID;
-                        t.Source = AlmeVo.Enums.TransactionSources.Invoice;
+                        t.Source = AlmeVo.Enums.TransactionSources.INVOICE;
                         t.TAcctID = dr.FieldOrDefault<int>("TAcctID");
                         t.UnitAccountID = dr.FieldOrDefault<int>("ClientID") * -1;
                         t.TempIndex = dr.FieldOrDefault<int>("TempIndex");

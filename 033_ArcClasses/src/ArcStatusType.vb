@@ -9,6 +9,10 @@ Public Class ArcStatusType
         Standard = 0
         Approved = 1
         Rejected = 2
+        ' The status form (062) names the same types these ways.
+        StandardStatus = Standard
+        ApprovalStatus = Approved
+        RejectionStatus = Rejected
     End Enum
 
     Private mStatusID As Integer = 0

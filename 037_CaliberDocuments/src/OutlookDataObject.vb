@@ -57,10 +57,13 @@ Public Class OutlookDataObject
     End Function
 
     ''' <summary>
-    ''' The contents of file i. Through COM the index goes in FORMATETC.lindex; a data object built
-    ''' in the program holds the streams as an array.
+    ''' The contents of file i. A data object built in the program holds the streams as an array;
+    ''' from a mail program they come through COM, the index in FORMATETC.lindex. Where COM gives
+    ''' nothing, the single stream the data object holds stands for the first file.
     ''' </summary>
     Private Function GetContents(ByVal index As Integer) As MemoryStream
+        Dim held As Object = mData.GetData("FileContents")
+        If TypeOf held Is MemoryStream() Then Return CType(held, MemoryStream())(index)
         Dim com As ComTypes.IDataObject = TryCast(mData, ComTypes.IDataObject)
         If com IsNot Nothing Then
             Dim fmt As New ComTypes.FORMATETC With {
@@ -69,15 +72,20 @@ Public Class OutlookDataObject
                 .lindex = index,
                 .tymed = ComTypes.TYMED.TYMED_ISTREAM Or ComTypes.TYMED.TYMED_HGLOBAL}
             Dim medium As ComTypes.STGMEDIUM
-            com.GetData(fmt, medium)
+            Dim fetched As Boolean = False
             Try
-                Return ReadMedium(medium)
-            Finally
-                ReleaseStgMedium(medium)
+                com.GetData(fmt, medium)
+                fetched = True
+            Catch ex As Exception When TypeOf held Is MemoryStream AndAlso index = 0
             End Try
+            If fetched Then
+                Try
+                    Return ReadMedium(medium)
+                Finally
+                    ReleaseStgMedium(medium)
+                End Try
+            End If
         End If
-        Dim held As Object = mData.GetData("FileContents")
-        If TypeOf held Is MemoryStream() Then Return CType(held, MemoryStream())(index)
         If TypeOf held Is MemoryStream AndAlso index = 0 Then Return CType(held, MemoryStream)
         Throw New InvalidOperationException("The dragged data holds no contents for file " & index & ".")
     End Function

@@ -198,7 +198,8 @@ Public Class ucDocuments
     ''' Runs on the worker: reads the documents filed under the object handed to RunWorkerAsync,
     ''' gives them to that object's Documents (so the object's Save writes what is changed here) and
     ''' adds a row for each. With Show Web Documents checked only the documents shown on the web are
-    ''' listed. A cancelled load stops adding rows. The object goes on to RunWorkerCompleted.
+    ''' listed. A cancelled load stops adding rows. The object goes on to RunWorkerCompleted, also
+    ''' when the load fails.
     ''' </summary>
     Private Sub bwLoad_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs) Handles bwLoad.DoWork
         Dim obj As Object = e.Argument
@@ -223,6 +224,9 @@ Public Class ucDocuments
                     CreateDGRow_THREADSAFE(dgDocs, dgr, New Object() {doc.DocTitle, doc.DocType, doc.DocSize, IIf(doc.UploadDate <= dNull(Nothing), "<not uploaded yet>", doc.UploadDate), doc.AddedBy, doc.DisplayOnWeb})
                 Next
             End If
+        Catch ex As Exception
+            ' A failed load leaves the grid empty; the message is shown on the control's thread.
+            Invoke(Sub() MsgBox("The documents could not be loaded.  The error was:  " & ex.Message, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Document Error"))
         Finally
             mDocumentLoadRan = True
         End Try

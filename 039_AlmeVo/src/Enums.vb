@@ -120,6 +120,7 @@ Public Class Enums
         Acceptance = 2
         Rejection = 3
         FollowUp = 4
+        Standard = InProcess ' the name the stage form (062) gives a plain in-process stage
     End Enum
 
     Public Enum ARC_StepTypes
@@ -200,6 +201,12 @@ Public Class Enums
         Integrated = 14
         MOO = 15
         pentegra = 16
+        ' Names the AP payment forms (015) use that no member above stands for.
+        AllianceAPI = Alliance
+        CAB = CAB_MOH_MutualPay
+        ' Names the invoice entry part (024) uses: those that name a member above are joined to it.
+        Bank_Mutual_Service_Pay = CAB_MOH_MutualPay
+        DalviTec = 17
     End Enum
 
     Public Enum AdvancedIntegrationCredentialTypes
@@ -213,6 +220,7 @@ Public Class Enums
     Public Enum AlertEventTypes
         GlobalMessage = 0
         GLEntryPosted = 1
+        GLPosting = GLEntryPosted ' the name the central disbursing globals (022) raise it under
         BankAccountReconciliation = 2
         BankAccountReconciliationReversed = 3
         LockBoxFileProcessed = 4
@@ -523,6 +531,8 @@ Public Class Enums
         ReadyToPayInvoice = InvoiceReadyToPay
         VoidInvoice = InvoiceVoided
         PostBillInGL = InvoiceAPPosted
+        ' Names the invoice entry part (024) uses: those that name a member above are joined to it.
+        ProcessGLEntriesPosted = GLEntryPosted
     End Enum
 
     Public Enum AlertGatewayTypes
@@ -685,6 +695,14 @@ Public Class Enums
         ''' None is -1, so an uninitialised AccountingBasis value is 0, which is Cash.
         ''' </summary>
         None = -1
+        ' Names the AP parts (053, 022) use: cash basis is the paid basis, accrual the incurred one.
+        CashBasis = Cash
+        Paid = Cash
+        Incurred = Accrual
+        ' Names the invoice entry part (024) uses: those that name a member above are joined to it.
+        AccrualBasis = Accrual
+        Accrual_Basis = Accrual
+        AccruedBasis = Accrual
     End Enum
     ''' <summary>
     ''' These flags indicate assignment permissions for the membership of a user group.
@@ -768,6 +786,13 @@ Public Class Enums
         PropertyMaxx
         ProviderInvoice ' clients that only enter provider invoices (never central disbursing)
         CaliberFHA ' a module the document control (037) names: its clients keep no web documents
+        ecCalRental = Rental ' the name the budgeting form (046) gives the rental module
+        ' The module of the clients the billing files (029) leave out of the pending-charge filter.
+        MODULE_CELLS
+        ' Names the invoice entry part (024) uses: those that name a member above are joined to it.
+        Corporate = CorporateAcct
+        ' The report group form (089) keeps the violation (deed restriction) options to associations.
+        DeedRestrictions = HOA
     End Enum
 
     ''' <summary>
@@ -806,6 +831,11 @@ Public Class Enums
     ''' the closing:  WebClient, WebPeriod, and WebOwnerLedgers.  The numeric values
     ''' assigned to each object are used within this class library to control the steps
     ''' that should be followed during closing.</remarks>
+    ''' <summary>The kinds of posting batch GetNextBatchID opens (015 voids and reissues payments under InvoicePayments).</summary>
+    Public Enum BatchTypes
+        InvoicePayments = 0
+    End Enum
+
     Public Enum ClosingTypes
         ''' <summary>
         ''' Per the remarks, these numbers steer the closing steps, so AR 0, AP 1 and GL 2 must keep
@@ -819,6 +849,15 @@ Public Class Enums
         AccountsPayable = AP
         GeneralLedger = GL
         AllTransactions = 3
+        ' The management-company billing classes (080) check AR postings under this name.
+        OwnerSite = AR
+        ' Names the invoice entry part (024) uses: those that name a member above are joined to it.
+        APClosing = AP
+        PayableClosing = AP
+        ' Names the report group form (089) uses for the closing dates.
+        AccountsReceivableClosingDate = AR
+        AccountsPayableClosingDate = AP
+        GeneralLedgerClosingDate = GL
     End Enum
 
     ''' <summary>
@@ -982,6 +1021,12 @@ Public Class Enums
         cbDate = [Date]
         cbTime = Time
         cbByte = [Boolean]
+        ' Names the report files (089) use: check box and date box are the Boolean and Date fields.
+        CheckBox = [Boolean]
+        DateBox = [Date]
+        None = cfNone
+        Telephone
+        OptionList
     End Enum
 
     ''' <summary>
@@ -1016,6 +1061,7 @@ Public Class Enums
         ' Names the Common_Objects files use that no member above stands for.
         ClientPortal_Contact
         ClientPortal_Member
+        Owner ' the start value the central disbursing globals (022) give before the site's type is read
     End Enum
 
     ''' <summary>
@@ -1106,6 +1152,8 @@ Public Class Enums
         ''' </summary>
         [Long]
         [Short]
+        ' The sign-in sheet (089) dates by a chosen date.
+        DateSelected
     End Enum
 
     ''' <summary>
@@ -1131,6 +1179,11 @@ Public Class Enums
         AdvancedStage
         ReprintedStatement
         StatementEmailed
+        ' Names the report files (089) use that no member above stands for.
+        NoAction
+        SpecialInstruction
+        TimeframeDefinitionChange
+        Unlock
     End Enum
 
     ''' <summary>
@@ -1146,11 +1199,25 @@ Public Class Enums
     Public Enum DelinquencyEditModes
         Master = 0
         [Override] = 1
+        ' Names the delinquency forms (002) use. The stage dialog edits the master stage (Standard,
+        ' Add) or a client's override of it; the override dialog edits one client's override
+        ' (Stage), or, opened from the master stage, sets it up for clients picked in turn.
+        Standard = Master
+        Add = Master
+        ClientOverride = [Override]
+        DEM_Override = [Override]
+        Stage = [Override]
+        DirectEditing = 2
+        StageSetup = DirectEditing
+        ClientDefault = 3
+        Duplicate = 4
     End Enum
 
     Public Enum DelinquencyFeeCostCenterOption
         UseCharge = 0
         UseSpecified = 1
+        ' The name the delinquency items (002) give the option that posts fees to the specified cost center.
+        InheritFromTransactions = UseSpecified
     End Enum
 
     Public Enum DelinquencyListSortTypes
@@ -1165,6 +1232,11 @@ Public Class Enums
         accountnumber
         totalbalance
         delinquentbalance
+        ' Names the delinquency list (002) sorts by.
+        UnitAccountNumber = accountnumber
+        UnitName = lastname
+        NextDateToBill = 7
+        Status = 8
     End Enum
 
     Public Enum DelinquencyMailingTypes
@@ -1174,6 +1246,16 @@ Public Class Enums
         ' Names the Common_Objects files use that no member above stands for.
         LetterFromCorpToOwner = 3
         NA = 4
+        ' Names the delinquency stage forms (002) give the two mailing boxes (Standard, Certified).
+        Letter = Standard
+        MailMerge = Standard
+        Renter = Standard
+        Rentee = Standard
+        Postcard = Certified
+        ExternalMailingProvider = Certified
+        Owner = Certified
+        Unit = Certified
+        Unknown = -1 ' a batch item whose mailing type is not yet known
     End Enum
 
     Public Enum DelinquencyStatuses
@@ -1258,6 +1340,8 @@ Public Class Enums
     Public Enum EmailReportTypes
         EmailAlert = 0
         StatementEmails = 1
+        ' The email alert report's (089) value before a type is given.
+        NA = -1
     End Enum
 
     ''' <summary>
@@ -1306,6 +1390,9 @@ Public Class Enums
         ' Names the Common_Objects files use that no member above stands for.
         Suspend
         [nothing]
+        ' Names the report files (089) use.
+        DelinquencyException = [Delinquency]
+        BillingException = [Billing]
     End Enum
 
     Public Enum FTPEncryptionTypes
@@ -1342,6 +1429,9 @@ Public Class Enums
         Daily = 4
         ' Names the Common_Objects files use that no member above stands for.
         Triannualy = 5
+        ' Names the report files (089) use.
+        Annual = Annually
+        SemiAnnual = SemiAnnually
     End Enum
 
     Public Enum GLHistoryOptions
@@ -1374,6 +1464,7 @@ Public Class Enums
         Month
         Day
         Year
+        Annual = Year ' the name the interest process (002) uses
     End Enum
 
     Public Enum InterestProcessErrorTypes
@@ -1517,6 +1608,9 @@ Public Class Enums
         Fixed
         AmountPer
         Time
+        ' Names the billing files (029) use.
+        FixedAmount = Fixed
+        TimeCharge = Time
     End Enum
 
 
@@ -1536,6 +1630,8 @@ Public Class Enums
         <Description("Ready to Post")> ReadyToPost
         Posted
         Cancelled
+        ' The billing files (029) name a charge not yet reviewed so.
+        Created = PendingReview
     End Enum
 
 
@@ -1668,12 +1764,20 @@ Public Class Enums
         Undefined
         TenantDueDiligence
         Loan
-        ' Other names the document control (037) gives these types.
+        ' Note types the note form (043) names that no member above stands for.
+        ClientDialer
+        Dialer
+        PublicHomeowner
+        ' Note types the invoice entry part (024) names that no member above stands for.
+        GeneralNote
+        Miscellaneous
+        ' Other names the document control (037) gives these types (new members go above these).
         None = Undefined
         RFUnit = Unit
         ClientContacts = ClientContact
         APVendor = Vendor
         APInvoice = Invoice
+        DelinquencyNote = Delinquency ' the name the delinquency part (002) uses
     End Enum
 
     ''' <summary>
@@ -1704,6 +1808,33 @@ Public Class Enums
         Delete = Deleted
         Exist = NoChange
         Unmodified = NoChange
+        None = NoChange
+        eNone = NoChange
+        Loaded = NoChange
+        Standard = NoChange
+        Created = [New]
+        Pending = [New]
+        StateNew = [New]
+        NewState = [New]
+        NewObject = [New]
+        csAdd = [New]
+        StateDirty = Modified
+        Editing = Modified
+        UpdatedObject = Modified
+        csEdit = Modified
+        StateDeleted = Deleted
+        DeleteMe = Deleted
+        Removed = Deleted
+        MarkForDeletion = Deleted
+        ' Names the report generator (061) gives a current (not deleted) document.
+        OS_Current = NoChange
+        Active = NoChange
+        ' Names the invoice entry part (024) uses: those that name a member above are joined to it.
+        Insert = [New]
+        NewRecord = [New]
+        SavedUnchanged = NoChange
+        Updated = Modified
+        Dirty = Modified
     End Enum
 
     ''' <summary>
@@ -1802,6 +1933,7 @@ Public Class Enums
         AutomatedScheduledItem
         MiscellaneousLetters
         ArchitecturalStage
+        Architectural_Stage = ArchitecturalStage ' the name the stage class (062) uses
         ''' <summary>
         ''' Division through ArchitecturalStage count up from 0, so ArchitecturalStage is 86 and no
         ''' member has 87 or 88. Statement restarts the count at 89, and Applicant (90) through
@@ -1885,6 +2017,21 @@ Public Class Enums
         PROJECT
         Plat
         UnitContactJunction
+        ' Payee types the AP check-printing part (053) names that no member above stands for.
+        Clients = Client
+        Insurer = 400
+        Pharmacy = 401
+        ' Names the report generator (061) uses.
+        OT_Client = Client
+        OT_Report_Cover_Sheet = ReportCoverSheet
+        ' Names the invoice entry part (024) uses: those that name a member above are joined to it.
+        APInvoice = Invoice
+        Employees = Employee
+        OtherPayee = 402
+        OtherPayees = OtherPayee
+        otOtherPayee = OtherPayee
+        CorpDocuments = 403
+        Investor = 404
     End Enum
 
 
@@ -1940,6 +2087,10 @@ Public Class Enums
         None = 0
         [Notify]
         [Force]
+        ' Names the invoice entry part (024) uses: those that name a member above are joined to it.
+        DoNotEnforce = None
+        Warning = [Notify]
+        Restrict = [Force]
     End Enum
 
     ''' <summary>
@@ -2015,6 +2166,52 @@ Public Class Enums
         PostingBatchCheck = -13
         CreditMemoSelection = -14
         FundsTransfer = -15
+        Unspecified = Undefined
+        ' Names the AP payment forms (015) use that no member above stands for.
+        CashierCheck = CashiersCheck
+        PrintCheck = Check
+        Wired = WireTransfer
+        Wire = WireTransfer
+        Manual = ManualCheck
+        AvidCard = Avid
+        eAvidPayment = Avid
+        eVeltalixPayment = Veltalix
+        OnlineCheck = -16
+        OnlineEFT = -17
+        PaperDraft = -18
+        PaperSignature = -19
+        ICCard = -20
+        ProCard = -21
+        PayLine = -22
+        CaliPay = -23
+        CAB_Bill_Pay = -24
+        ' Names the AP check-printing part (053) uses: those that name a member above are joined to it.
+        CheckOnLine = Online
+        DirectDeposit = ACH
+        ElectronicTransfer = API
+        Cashiers_Check = CashiersCheck
+        Credit_Card = CreditCard
+        Money_Order = MoneyOrder
+        Wire_Transfer = WireTransfer
+        CentralDisbursementPayment = CentralDisbursing ' the name central disbursing (022) gives it
+        Batch = -40
+        Blank = -41
+        MiscCharge = -42
+        VirtualCard = -43
+        RecurringCheck = -44
+        Other = -45
+        ' Names the invoice entry part (024) uses: those that name a member above are joined to it.
+        CentralDisbursement = CentralDisbursing
+        MEMO = CreditMemoApplied
+        ManualPayment = ManualCheck
+        MutualPayment = MutualPay
+        NotSet = Undefined
+        OnlinePayment = Online
+        ACH_Rejected = -46
+        AdvancedPurchase = -47
+        Escrow = -48
+        Generic = -49
+        ManualWithOnlineInvoice = -50
     End Enum
 
     Public Enum PaymentValidationCodes
@@ -2087,6 +2284,7 @@ Public Class Enums
         ' Names the Common_Objects files use that no member above stands for.
         AR = 2
         GL = 3
+        Payments = Credit ' the name the interest process form (002) gives payment codes
     End Enum
 
     Public Enum PrePopulateTypes
@@ -2132,6 +2330,21 @@ Public Class Enums
         Irs1099Nec
         ' Names the AP classes (035, 073) use that no member above stands for.
         AP_CHECKS = Check
+        ' Names the AP payment forms (015) use that no member above stands for.
+        CheckSetting = Check
+        ' Names the AP check-printing part (053) uses for the check printer.
+        CheckPrinting = Check
+        Checks = Check
+        Payment = Check
+    End Enum
+
+    ''' <summary>
+    ''' The dir argument of the xNullFunctions readers (0 reads a value into its default) under the
+    ''' names the AP check-printing part (053) passes.
+    ''' </summary>
+    Public Enum DBNullReturnTypes
+        Zero = 0
+        BlankString = 0
     End Enum
 
     Public Enum PrintingProviders
@@ -2387,6 +2600,253 @@ Public Class Enums
         CitySreets
         ' The printing files (074) name the letters report so.
         LatterSendReportByLetter = LettersReport
+        ' Document and attachment report types the report generator (061) names.
+        AccountsChargesDue_WithSpecificNoteSequence = CitySreets + 1
+        AP_Invoice
+        AP_Invoice_Itemized
+        Asset_Report
+        Balance_Sheet
+        Deal_Valuation_Report
+        Net_Income
+        SAS70
+        Correspondence
+        State_Correspondence
+        Authorization_Form
+        Quote
+        Ticket_Conversion
+        Lease_Agreement_Request
+        Vendor_Quote_Request
+        ' 061's other name for the type a positive (user-defined) report ID runs as.
+        Quick_Call = AccountsChargesDue_WithSpecificNoteSequence
+        ' Names the report files (089) use that no member above stands for.
+        ACH
+        ACHCustomers
+        ACHPaymentPlan
+        ACHPendingPaymentReport
+        ACHRegister
+        APAgingReport
+        APDistribution
+        APNewInvoiceLogReport
+        APPayeeStatementDetail
+        APUniqueID2
+        AP_DISTRIBUTION_RECLASS_INVOICE
+        ARAgingByCCSingle
+        ARAgingByLastName
+        ARAgingByLotNumber
+        ARAgingByName
+        ARAgingDetailReport
+        ARAgingDetailbyLotNumber
+        ARAgingDetailbyLotNumberTransAcct
+        ARAgingDetailbyStreetName
+        ARAgingReportByPC
+        ARAgingReportDetail
+        ARAgingbyCC
+        ARAgingbyPC
+        ARAgingbyPCCC
+        ARAgingbyPCPrep
+        ARTransactionReport
+        ARTransactionsByPostingCode
+        AccountReceivableAgingByPostingCodeSelectionAndSingleCostCenter
+        AccountsAndCostCenterSelection
+        AccountsReceivableDetail
+        AccountsReceivableStatement
+        AgingByPostingCode
+        AgingByPostingCodeSingleCostCenFin
+        AgingByPostingCodeSingleCostCenter
+        AgingByStreet
+        AgingReportPostingCodeSelection
+        AllJEReport
+        AmountReceivable
+        AnnualBudget
+        ApUniqueID
+        Architectural
+        ArchitecturalReportGroup
+        BREXceptionsReport
+        BalanceSheetAmendment
+        BalanceSheetByCostCenter
+        BalanceSheetByMonth
+        BalanceSheetSingleCostCenter
+        BankCertificate
+        BankReconByDate
+        BankReconciliationReport
+        BankStatement
+        BankStatementsPDF
+        BillingRunVerificationReport
+        BudgetComparision
+        BudgetComparisonByPC
+        BudgetComparisonByPCCC
+        BudgetComparisonByPostingCode
+        BudgetComparisonCondensedFormat
+        BudgetComparisonTwelveMonths
+        BudgetComparisonvsActual
+        BudgetDetail
+        BudgetEvaluation
+        Budget_Comparison_vs_Actual
+        Budget_Comparison_vs_Actual_CostCenter
+        BusinessUnitCashApplication
+        ByCostCenterBudgetComparisonCondensedFormat
+        CTAClientContact
+        CTAClientInformation
+        CUSTOM_REPORT
+        CashApplicationReportCC
+        CashFlow
+        CashFlowByCostCenter
+        CashFlowEnhanced
+        CashFlowStatementbyMonth
+        CheckRegOneAccountWithBalancing
+        CheckRegisterByAccount
+        CheckRegisterSingleTransactionCategory
+        CheckRegistersByDate
+        ClassicBalanceSheet
+        ClientActivity
+        ClientFinance_BudgetComparison
+        ClientGLBalance
+        ClosingPeriodsReport
+        CondensedBalanceSheet
+        CondensedBudget
+        CondensedBudgetCombined
+        CorpAcctAge
+        CostCenterDirectory
+        CostCenterListing
+        DG1099Report
+        DXGridReport
+        DataGridReportGroupedControls
+        DataGridReportGroupedWithDetailLine
+        EMAIL_ALERT
+        EscrowDocs
+        Exceptions
+        Fines
+        FullCheckRegisterReport
+        FundBalanceReport
+        GL
+        GLCC
+        GLCCT
+        GLMonthEndByAcctRefined
+        GLReport
+        GLReportByCC
+        GLTCC
+        GLTransactionDetailbyPostingDate
+        GLTransactionDetailbyPostingDateMonth
+        GLTransactionDetailbyPostingDateMonthR
+        GLTransactionsByAccount
+        GLTransactionsByCostCenter
+        GLTrialBalanceCC
+        GeneralLedger
+        GeneralLedgerReportRG
+        GeneralLedgerReportU
+        GeneralLedgerSumByFundAndTAcct
+        HomeApprovedBudgetReport
+        HomeBanktInfoReport
+        Homeowner
+        HomeownerActivityBasicCC
+        HomeownerActivityRepByCCAndCSC
+        HomeownerActivityRepByCCAndCSCEnh
+        HomeownerActivityReport
+        HomeownerActivityReportEnhanced
+        HomeownerStreet
+        Homeowner_Activity_Annex
+        Homeowner_Contact
+        INTERESTREPORT
+        ImplementationDocuments
+        IncomeStatement
+        IncomeStatementByCostCenter
+        IncomeStatementComp
+        IncomeStatementSingleCostCenFin
+        IncomeStatementSingleCostCenter
+        IncomeStatementTrendByCC
+        InterestProcessError
+        InvoiceSummary
+        KBDetailed
+        KeysReportGenerator
+        LastOptOut
+        LeaseExpirationReport
+        LeaseProfile
+        LettersBulk
+        LockboxReportingCodes
+        MUTUALPAYBANKACCOUNTSREPORT
+        MailingMatrix
+        Maintenance
+        MaintenanceReportGroup
+        MassAdvance
+        MelretroCustomBalanceSheet
+        MutualPayVendorsReport
+        Nine_One_One
+        Nine_One_One_Detail
+        OpenTransactions
+        OwnerNames
+        OwnerTenantRoster
+        PENDINGOUTGOINGACHPAYMENTREPORT
+        PREPAID
+        Parking
+        PassBadgeKey
+        PayPlansDetail
+        PayPlansSummary
+        PayPlansSummary_by_PlanName
+        PaymentRegister
+        PendingOneTimeACH
+        Pets
+        PrepaidBalance
+        PrepaidByTAcct
+        PrepaidCCReport
+        PrepaidLedger
+        Program_Errors
+        PropertyChecklist
+        PyramidCustomReportRentRoll
+        PyramidCustomReportRentRollDetailReport
+        Reconcilation
+        ReconciliaitionReportOutstandingOnly
+        RentRoll
+        RentRollByPC
+        RentRollByPCCC
+        RentRollByPCCCDetailed
+        RentRollByPCDetailed
+        RentRollDetail
+        RentRollReportByCostCenter
+        ReportObject
+        RevenuesAndExpenses
+        RptARAgingDetailByTAcct
+        RptVendor1099AllDetailsReportAsOfFinal
+        SubsidiaryReportDetail
+        TAcctReport
+        TenantReport
+        TransBillingListing
+        Unit
+        UnitNoTransaction
+        UnitPhoto
+        VacantClosingReport
+        VehicleRosterReport
+        Vendor1099AllDetailsHomeReport
+        Vendor1099Listing
+        VendorList
+        ViolationsCount
+        ViolationsList
+        ViolationsReportGroup
+        _Custom_Report
+        _CynoViaScheduledPaymentReport
+        dOutInvMatrix
+        miscBRItemsReport
+        miscBRPreviewReport
+        rptARReports
+        rptBudgetComparison
+        rptDriveOrderList
+        rptHomeownerActivityReportDetailCC
+        rptNetProClicks
+        rptPELRAVELBudgetBalanceCCSumSU
+        rptPELRAVELBudgetComparison
+        rptPELRAVELBudgetVariance
+        rptPELRAVELBudgetVarianceCC
+        rptPELRAVELForecastVariance
+        rptPELRAVELForecastVarianceCC
+        rptPELRAVELMonthlyFlBud
+        rptPELRAVELOpCapBudgetVariance
+        rptPELRAVELOpCapBudgetVarianceCC
+        rptPELRAVELOpCapBudgetVarianceCCSU
+        rptRemittanceACHReasPosting
+        rtRentRollDetailReport
+        sbTitle
+        ucFullCheckRegisterSingleAccount
+        vSecurityDeposits
+        AccountsReceivableAged
     End Enum
 
     Public Enum ReportsToolboxTypes
@@ -2690,6 +3150,11 @@ Public Class Enums
         None
         StartDate
         MailingAddress
+        ' Names the report files (089) use.
+        ByUnitAddress = UnitAddress
+        ByUnitLotNumber = LotNumber
+        ByStartDate = StartDate
+        ByMailingAddress = MailingAddress
     End Enum
 
     Public Enum StatementFrequencies
@@ -2749,6 +3214,8 @@ Public Class Enums
         ReportCoverSheet
         ' Names the Common_Objects files use that no member above stands for.
         Move
+        ' The report group form (089) loads the templates of every usage.
+        All = -1
     End Enum
 
     Public Enum Ten99Types
@@ -2762,6 +3229,8 @@ Public Class Enums
         MISC = OtherIncome
         ATY = GrossProceeds
         None = -1
+        ' The 1099 detail report (089) reads the medical and legal threshold.
+        MedicalLegal = 4
     End Enum
 
     Public Enum ToggleStates
@@ -2842,6 +3311,11 @@ Public Class Enums
         ' Names the printing files (074) use.
         Homeowner = Contact
         Manager = Employee
+        CreditClerk = Employee ' the AP payment form (053) signs its clerk in as an employee
+        ' The billing files (029) name an employee user so.
+        Normal = Employee
+        ' Names the invoice entry part (024) uses: those that name a member above are joined to it.
+        User = Employee
     End Enum
 
     Public Enum ViolationActionReferenceTypes
@@ -2970,6 +3444,68 @@ Public Class Enums
         RemoveCustomApprover = 26
         CancelApprovedCheck = 27
         DeleteCheck = 28
+        ' Names the AP payment forms (015) use that no member above stands for.
+        Paid = InvoicePaid
+        ' Names the billing files (029) use.
+        Create = InvoiceCreated
+        Receive = InvoiceReceived
+        Validate = InvoiceValidated
+        Hold = InvoiceOnHold
+        PostToGL = InvoicePostedToGL
+        APApprove = InvoiceAPApproved
+        ManagerApprove = InvoiceMgrApproved
+        BoardApprove = InvoiceBoardApproved
+        ' Names the invoice entry part (024) uses: those that name a member above are joined to it.
+        APUnApproved = InvoiceAPApprovedCleared
+        MgrUnApproved = InvoiceMgrApprovedCleared
+        BoardUnApproved = InvoiceBoardApprovedCleared
+        ApproveforPayment = InvoiceReadyToPay
+        ExpenseReclassed = ReclassExpenseItem
+        InsuranceOverride = VendorInsuranceOverride
+        Post = InvoicePostedToGL
+        Received = InvoiceReceived
+        RemovedFromHold = InvoiceOnHoldCleared
+        UnPostToGL = InvoicePostedToGLCleared
+        UnReceived = InvoiceReceivedCleared
+        UnValidated = InvoiceValidatedCleared
+        Validated = InvoiceValidated
+        UnapprovedNow = InvoiceAPApprovedCleared
+        RejectPayment = 40
+        ReversePaymentRejection = 41
+        AP_POST_VOID = 42
+        Register = 43
+        ValidateTransaction = 44
+        SET_FOR_RETURN = 45
+        ReTakethispaymentoffthescheduledboard = 46
+        APPROVE_AS_NEW_FORM = 47
+        APPROVE_IMAGE_FROM_APPROVE_REJECT_SCREEN = 48
+        APPROVE_PENDING_HOLD_IMAGE_FROM_APPROVE_REJECT_SCREEN = 49
+        REJECT_FULL_FROM_APPROVE_REJECT_SCREEN = 50
+        REJECT_IMAGE_FROM_APPROVE_REJECT_SCREEN = 51
+        DELETE_IMAGE = 52
+        PAY_IMAGE = 53
+        PAY_IMAGE_OFFLINE = 54
+        VIEW_DOCS_SWITCH_GROUP = 55
+        account_for_change_to_certification_state = 56
+        ' Names the report files (089) use.
+        Created = InvoiceCreated
+        On_Hold = InvoiceOnHold
+        Posted_to_GL = InvoicePostedToGL
+        AP_Approved = InvoiceAPApproved
+        Manager_Approved = InvoiceMgrApproved
+        Board_Approved = InvoiceBoardApproved
+        Ready_To_Pay = InvoiceReadyToPay
+        Received_Cleared = InvoiceReceivedCleared
+        Validated_Cleared = InvoiceValidatedCleared
+        On_Hold_Cleared = InvoiceOnHoldCleared
+        Posted_to_GL_Cleared = InvoicePostedToGLCleared
+        AP_Approved_Cleared = InvoiceAPApprovedCleared
+        Manager_Approved_Cleared = InvoiceMgrApprovedCleared
+        Board_Approved_Cleared = InvoiceBoardApprovedCleared
+        Ready_To_Pay_Cleared = InvoiceReadyToPayCleared
+        Paid_Cleared = InvoicePaidCleared
+        Rejected_Cleared = InvoiceRejectedCleared
+        Detail_Line_Item_Removed = InvoiceLineItemRemoved
     End Enum
 
     Public Enum WorkFlowItemTypes
@@ -2977,6 +3513,8 @@ Public Class Enums
         InvoiceItem
         ' Names the AP classes (035, 073) use that no member above stands for.
         ApprovalItem = Invoice
+        ' Names the invoice entry part (024) uses: those that name a member above are joined to it.
+        AP_Invoice = Invoice
     End Enum
 
     ''' <summary>

@@ -88,7 +88,7 @@ Partial Public Class frmBudgeting
                     ' The font is replaced only when it is not already bold, so repeated draws of
                     ' the same cell do not keep creating Font objects.
                     If Not e.Appearance.Font.Bold Then
-                        e.Appearance.Font = New Drawing.Font(e.Appearance.Font.Name, e.Appearance.Font.Size, FontStyle.Bold)
+                        e.Appearance.Font = New System.Drawing.Font(e.Appearance.Font.Name, e.Appearance.Font.Size, FontStyle.Bold)
                     End If
                 Else
                     ' For -1 rows only the GLAccount caption is drawn. Every other cell shows an
@@ -99,7 +99,7 @@ Partial Public Class frmBudgeting
             ElseIf xNullFunctions.iNull(gvBudget.GetDataRow(e.RowHandle)("AccountID"), 0, True) = -2 Then
                 If e.Column.FieldName = "GLAccount" Then
                     If Not e.Appearance.Font.Bold Then
-                        e.Appearance.Font = New Drawing.Font(e.Appearance.Font.Name, e.Appearance.Font.Size, FontStyle.Bold)
+                        e.Appearance.Font = New System.Drawing.Font(e.Appearance.Font.Name, e.Appearance.Font.Size, FontStyle.Bold)
                     End If
                 End If
 
@@ -356,6 +356,25 @@ Partial Public Class frmBudgeting
             timer.Stop()
             MethodTimeLogger.Log(MethodBase.GetCurrentMethod(), timer.ElapsedMilliseconds, "GL.Budgeting")
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Unsaved work (any state but None) is offered for saving before the form closes: Yes saves
+    ''' and keeps the form open when the save fails, No drops the changes, Cancel keeps the form open.
+    ''' </summary>
+    Private Sub frmBudgeting_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+        If mState <> Enums.ObjectStates.None Then
+            Select Case MsgBox("Do you want to save your changes?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "Save Changes")
+                Case MsgBoxResult.Yes
+                    If Not Save(False) Then e.Cancel = True
+                Case MsgBoxResult.Cancel
+                    e.Cancel = True
+            End Select
+        End If
+    End Sub
+
+    Private Sub pbMainBudgetingHelp_Click(sender As Object, e As EventArgs) Handles pbMainBudgetingHelp.Click
+        ToolTips.ToolTipFunctions.GetNaviToolTip(sender)
     End Sub
 
 End Class

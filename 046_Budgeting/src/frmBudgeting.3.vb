@@ -19,7 +19,7 @@ Partial Public Class frmBudgeting
     Private bValueChanged As Boolean = False
     Private mbLoadingBudget As Boolean = False
 
-    Private iTot As Decimal = 0, eTot As Decimal = 0
+    Private iTot As Decimal = 0
     Private mCurdgCellRow As Integer = 0
     Private mCurDGCellCol As Integer = 0
     Private mcurVAl As Decimal = 0

@@ -64,7 +64,7 @@ Partial Public Class frmBudgeting
 									'New Item
 									Dim oBI As New Common_Objects.BudgetItem
 									With oBI
-										.Amount = decNull(Item:=dr.Item("Month" & CStr(iCounter)))
+										.Amount = decNull(dr.Item("Month" & CStr(iCounter)))
 										.BudgetLineID = oBL.BudgetLineID
 										.BudgetID = curBudget.BudgetID
 										.Month = iCounter

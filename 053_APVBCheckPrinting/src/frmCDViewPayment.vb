@@ -228,7 +228,7 @@ Public Class frmCDViewPayment
 
                             ' Centres the overlay. A 2550 pixel wide image with a 600 pixel wide
                             ' gif puts the gif at x = 975.
-                            thisGraph.DrawImage(gifBirthday, (PI.Image.Width - gifBirthday.Width) / 2, (PI.Image.Height - gifBirthday.Height) / 2)
+                            thisGraph.DrawImage(gifBirthday, CSng((PI.Image.Width - gifBirthday.Width) / 2), CSng((PI.Image.Height - gifBirthday.Height) / 2))
                         End If
                     Else
                         cp.Stub = PI

@@ -18,7 +18,6 @@ Imports SharedObjects
 Imports AlmeVo
 
 Imports ControlsLib
-Imports ErrorReporting
 Imports EventFactory
 Imports DevExpress.XtraEditors
 
@@ -483,18 +482,18 @@ Public Class frmPayment
             If ckSet IsNot Nothing Then
                 With CType(ckSet, Common_Objects.CheckSetting)
 
-                    fntClientName = New Font(.ClientNameFontName, .ClientNameFontSize, .ClientNameFontStyle)
-                    fntClientPhone = New Font(.ClientPhoneFontName, .ClientPhoneFontSize, .ClientPhoneFontStyle)
-                    fntClientAddress = New Font(.ClientAddressFontName, .ClientAddressFontSize, .ClientAddressFontStyle)
-                    fntCheckNumber = New Font(.CheckNumberFontName, .CheckNumberFontSize, .CheckNumberFontStyle)
-                    fntDate = New Font(.DateFontName, .DateFontSize, .DateFontStyle)
-                    fntAddressee = New Font(.AddresseeFontName, .AddresseeFontSize, .AddresseeFontStyle)
-                    fntAmount = New Font(.AmountFontName, .AmountFontSize, .AmountFontStyle)
-                    fntAmountText = New Font(.AmountTextFontName, .AmountTextFontSize, .AmountTextFontStyle)
-                    fntMailingAddress = New Font(.MailingAddressFontName, .MailingAddressFontSize, .MailingAddressFontStyle)
-                    fntMemo = New Font(.MemoFontName, .MemoFontSize, .MemoFontStyle)
-                    fntHeader = New Font(.HeaderFontName, .HeaderFontSize, .HeaderFontStyle)
-                    fntRows = New Font(.RowsFontName, .RowsFontSize, .RowsFontStyle)
+                    fntClientName = New Font(.ClientNameFontName, .ClientNameFontSize, CType(.ClientNameFontStyle, FontStyle))
+                    fntClientPhone = New Font(.ClientPhoneFontName, .ClientPhoneFontSize, CType(.ClientPhoneFontStyle, FontStyle))
+                    fntClientAddress = New Font(.ClientAddressFontName, .ClientAddressFontSize, CType(.ClientAddressFontStyle, FontStyle))
+                    fntCheckNumber = New Font(.CheckNumberFontName, .CheckNumberFontSize, CType(.CheckNumberFontStyle, FontStyle))
+                    fntDate = New Font(.DateFontName, .DateFontSize, CType(.DateFontStyle, FontStyle))
+                    fntAddressee = New Font(.AddresseeFontName, .AddresseeFontSize, CType(.AddresseeFontStyle, FontStyle))
+                    fntAmount = New Font(.AmountFontName, .AmountFontSize, CType(.AmountFontStyle, FontStyle))
+                    fntAmountText = New Font(.AmountTextFontName, .AmountTextFontSize, CType(.AmountTextFontStyle, FontStyle))
+                    fntMailingAddress = New Font(.MailingAddressFontName, .MailingAddressFontSize, CType(.MailingAddressFontStyle, FontStyle))
+                    fntMemo = New Font(.MemoFontName, .MemoFontSize, CType(.MemoFontStyle, FontStyle))
+                    fntHeader = New Font(.HeaderFontName, .HeaderFontSize, CType(.HeaderFontStyle, FontStyle))
+                    fntRows = New Font(.RowsFontName, .RowsFontSize, CType(.RowsFontStyle, FontStyle))
                     LoadHeaders(.Headers)
                     LoadRows(.Rows)
                     ' A successful load clears any abort set earlier.
@@ -670,7 +669,7 @@ Public Class frmPayment
         Dim oPayment As Abstracts.AP.Payments.PaymentABS = GetNewPayment()
 
         ' A credit memo payment skips the print dialog whatever the button text says.
-        If oPayment.PaymentType = Abstracts.AP.APEnums.PaymentTypes.CreditMemoApplied Then
+        If oPayment.PaymentType = Enums.PaymentTypes.CreditMemoApplied Then
             'Don't show the print dialog if the user is paying with a credit memo
             bMarked = True
         End If

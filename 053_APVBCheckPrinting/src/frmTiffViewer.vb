@@ -312,9 +312,9 @@ Public Class frmTiffViewer
                     ' height: 393 - 2 = 391 high and 1700/2200 * 393 = about 304 wide.
                     If (CDbl(newHeight) / CDbl(pnlImage.Height)) > (CDbl(newWidth) / CDbl(pnlImage.Width)) Then
                         'the width is larger than the height when scaled.
-                        img = New Bitmap(Pages(currentPage).Page.Clone, newWidth / newHeight * pnlImage.Height * zoomValues(zoom), CType((pnlImage.Height * zoomValues(zoom) - 2), Integer))
+                        img = New Bitmap(Pages(currentPage).Page.Clone, CInt(newWidth / newHeight * pnlImage.Height * zoomValues(zoom)), CType((pnlImage.Height * zoomValues(zoom) - 2), Integer))
                     Else
-                        img = New Bitmap(Pages(currentPage).Page.Clone, CType(pnlImage.Width * zoomValues(zoom) - 2, Integer), newHeight / newWidth * pnlImage.Width * zoomValues(zoom))
+                        img = New Bitmap(Pages(currentPage).Page.Clone, CType(pnlImage.Width * zoomValues(zoom) - 2, Integer), CInt(newHeight / newWidth * pnlImage.Width * zoomValues(zoom)))
                     End If
 
                     pbMain.Image = img

@@ -95,7 +95,7 @@ Public Module Globals
                 gDT = New Data()
                 ' gCaliberExpress is only refreshed here, when the getter creates the data
                 ' object; assigning DT through the setter leaves it unchanged.
-                gCaliberExpress = gDT.IsCaliberExpress
+                gCaliberExpress = gDT.IsCaliberExpress(True)
             End If
             Return gDT
         End Get

@@ -288,7 +288,7 @@ Partial Public Class MassReportGenerator
                                                    New FieldCodeHelper("[WorkOrderNumber]"),
                                                    New FieldCodeHelper("[ViolationNumber]")})
 
-                                sentStatus = e.SendEmail(DefinedEmailSettings.SystemEmailAlerts, False, emailAddr, ccAddr, _listAttachments,
+                                sentStatus = e.SendEmail(EmailLibrary.Email.EmailSettingTypes.Alert, False, emailAddr, ccAddr, _listAttachments,
                                                     sSubj, sbod, erMsgArr)
 
 

@@ -88,7 +88,7 @@ Partial Public Class MassReportGenerator
                                 Dim pm As PaymentImage = DirectCast(doc, PaymentImage)
                                 ' Only check images produce a PDF. Other payment image types add
                                 ' nothing and leave the lists unchanged.
-                                If pm.ImageType = Enums.PaymentImageTypes.Check Then
+                                If pm.ImageType = AlmeVo.Enums.PaymentImageTypes.Check Then
                                     'Load Image with detail crop off
                                     pm.LoadImage(3)
                                     'add check void or copy void image to pm.image
@@ -260,7 +260,7 @@ Partial Public Class MassReportGenerator
     ''' This function retrieves the report data, fills the objects then renders the object to the PDF file
     ''' </summary>
     ''' <returns>True on success</returns>
-    Private Function GenerateIndividualReport(ByRef cmro As ClientMassReportObject, ByVal clntID As Integer, ByVal clntMM As Enums.CaliberMainModules, ByVal reportID As Integer, ByVal clientName As String, ByVal startDate As Date, ByVal endDate As Date, ByVal URDID As Integer, ByVal ReportGroupID As Integer, ByRef erMsg As String) As Boolean
+    Private Function GenerateIndividualReport(ByRef cmro As ClientMassReportObject, ByVal clntID As Integer, ByVal clntMM As AlmeVo.Enums.CaliberMainModules, ByVal reportID As Integer, ByVal clientName As String, ByVal startDate As Date, ByVal endDate As Date, ByVal URDID As Integer, ByVal ReportGroupID As Integer, ByRef erMsg As String) As Boolean
         ' Loads the saved parameters for this client, report and group and passes them to
         ' GenerateReportBody. Returns False with erMsg set on failure.
         Using cTimeProf As New CodeTimerProfiler("Run Report Group", System.Reflection.MethodInfo.GetCurrentMethod, False)
@@ -272,7 +272,7 @@ Partial Public Class MassReportGenerator
                 If reportID <= 0 Then
                     reporttype = CType((-1 * reportID), ReportTypes)
                 Else
-                    reporttype = Enums.ReportTypes.Quick_Call
+                    reporttype = AlmeVo.Enums.ReportTypes.Quick_Call
                 End If
 
                 Dim sel As String = ""

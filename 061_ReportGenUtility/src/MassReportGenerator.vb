@@ -117,7 +117,7 @@ Partial Public Class MassReportGenerator
 		End Using
 	End Sub
 
-	Private Function CleanupInvalidCharsFromName(ByVal name As String) As String
+	Private Shared Function CleanupInvalidCharsFromName(ByVal name As String) As String
 		Using LoggingService.MethodTimeLogger.Track(System.Reflection.MethodInfo.GetCurrentMethod,
 																							"Reports.Run Report Group")
 			Dim stopwatch As Stopwatch = Stopwatch.StartNew()

@@ -694,7 +694,7 @@ Public Class frmSuperReportViewer
 
                     Dim cpams As New ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, gUsr)
                     Dim tmpUser As New User
-                    If Not (Email.IsEmailBeta(cpams) And bAttachmentRestrictionOnEmail) Then
+                    If Not (EmailLibrary.Email.IsEmailBeta(cpams) And bAttachmentRestrictionOnEmail) Then
                         Dim sFromEmail As String = ""
                         ' The sender comes from the saved settings. When it is empty the user is
                         ' asked once and the answer is saved. An empty answer ends the export

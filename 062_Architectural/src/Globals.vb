@@ -4,6 +4,14 @@ Imports System.Windows.Forms
 Module Globals
 
   Public gCaliberExpress As Boolean = False
+  ''' <summary>
+  ''' The program's icon, for the forms' title bars (kept by SharedObjects).
+  ''' </summary>
+  Public ReadOnly Property Favicon As System.Drawing.Icon
+    Get
+      Return SharedObjects.Globals.Favicon
+    End Get
+  End Property
   Private gDT As CaliberData.Data
   Public Property DT() As CaliberData.Data
     Get

@@ -52,7 +52,7 @@ Public Class frmCheckedlistItem
             Dim ds As New DataSet
             Dim sErr As String = ""
             Dim sSQL As String = ""
-            sSQL = "EXEC LoadTemplates " & xNullFunctions.iNull(Common_Objects.Template.TemplateTypes.Architectural_Reports)
+            sSQL = "EXEC LoadTemplates " & xNullFunctions.iNull(Common_Objects.Template.TemplateTypes.Architectural)
             If Not Globals.DT.SelectFill(sSQL, "Templates", ds, sErr) Then
                 MsgBox(sErr, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                 Exit Sub

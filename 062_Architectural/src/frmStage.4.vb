@@ -222,7 +222,7 @@ Partial Public Class frmStage
                 ' shown.
                 If f.State <> Enums.ObjectStates.DeleteMe Then
                     Dim newRow As New DJDataGridViewRow
-                    newRow.CreateCells(dgFeesDX, f.FeeID, f.FeeTypeString, FormatCurrency(f.Amount), f.Description)
+                    newRow.CreateCells(dgFeesDX, New Object() {f.FeeID, f.FeeTypeString, FormatCurrency(f.Amount), f.Description})
                     ' The Tag holds the Fee itself, so SelectThisFee can match rows by FeeID.
                     newRow.Tag = f
                 End If

@@ -184,7 +184,7 @@ Partial Public Class frmStage
 			If frm.ShowDialog = DialogResult.OK Then
 				Dim CheckListItem As ARC_ChecklistItem = frm.CheckListItem
 				' Marked dirty so the edit is picked up on save. Column 0 shows the new name.
-				CheckListItem.State = Enums.ObjectStates.StateDirty
+				CheckListItem.State = AlmeVo.Enums.ObjectStates.StateDirty
 				nChecklistNode.SetValue(0, CheckListItem.Name)
 			End If
 		End If
@@ -199,7 +199,7 @@ Partial Public Class frmStage
 
 				' The item object is flagged deleted rather than dropped from any list. Only its
 				' tree node is removed.
-				CType(ndeleteNode.Tag, ARC_ChecklistItem).State = Enums.ObjectStates.StateDeleted
+				CType(ndeleteNode.Tag, ARC_ChecklistItem).State = AlmeVo.Enums.ObjectStates.StateDeleted
 				ndeleteNode.Parent.Nodes.Remove(ndeleteNode)
 			End If
 		End If
@@ -236,7 +236,7 @@ Partial Public Class frmStage
 						newChecklistItem.StageID = .StageID
 						' The copy is flagged new, so it gets its own record instead of sharing
 						' the source's.
-						newChecklistItem.State = Enums.ObjectStates.StateNew
+						newChecklistItem.State = AlmeVo.Enums.ObjectStates.StateNew
 						newChecklistItem.SubmissionTypeID = CType(nSubmissionTypeNode.Value, Integer)
 					End With
 
@@ -288,7 +288,7 @@ Partial Public Class frmStage
 
 			If MsgBox("Are you sure you want to delete this fee/deposit?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Confirm Delete") = MsgBoxResult.Yes Then
 				' The fee is flagged deleted, then the grid is reloaded from curStage.
-				DirectCast(Me.dgFeesDX.SelectedRows(0).Tag, Fee).State = Enums.ObjectStates.StateDeleted
+				DirectCast(Me.dgFeesDX.SelectedRows(0).Tag, Fee).State = AlmeVo.Enums.ObjectStates.StateDeleted
 				Me.LoadFees(False)
 			End If
 		End If
@@ -471,7 +471,7 @@ Partial Public Class frmStage
 					If lTemplateNode.Tag = "TemplateParent" Then
 						For Each lTemplate As BMTreeViewNode In lTemplateNode.Nodes
 							If lTemplate.Value = nselectedTemplate.Value Then
-								CType(lTemplate.Tag, ARC_StageTemplate).State = Enums.ObjectStates.StateDeleted
+								CType(lTemplate.Tag, ARC_StageTemplate).State = AlmeVo.Enums.ObjectStates.StateDeleted
 								NewTreeView.DeleteNode(lTemplate)
 								' Stop after the first match in this TemplateParent, because
 								' DeleteNode has just changed the collection being enumerated. At
@@ -484,7 +484,7 @@ Partial Public Class frmStage
 			Next
 		Else
 			' Flagged deleted, like the item it stands for, before its node leaves the tree.
-			CType(nselectedTemplate.Tag, ARC_StageTemplate).State = Enums.ObjectStates.StateDeleted
+			CType(nselectedTemplate.Tag, ARC_StageTemplate).State = AlmeVo.Enums.ObjectStates.StateDeleted
 			NewTreeView.DeleteNode(nselectedTemplate)
 		End If
 

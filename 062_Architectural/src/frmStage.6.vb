@@ -514,16 +514,16 @@ Partial Public Class frmStage
         tvNotificationDeparture.Enabled = chkLetterOnDeparture.Checked
     End Sub
 
-    Private Sub cmnuAddTemplate_Click(sender As Object, e As EventArgs)
+    Private Sub cmnuAddTemplate_Click(sender As Object, e As EventArgs) Handles cmNotificationsAddTemplate.Click
         Dim tsTemp As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
         Call NotificationAddTemplate(tsTemp.Name)
     End Sub
 
-    Private Sub cmnuRemoveTemplate_Click(sender As Object, e As EventArgs)
+    Private Sub cmnuRemoveTemplate_Click(sender As Object, e As EventArgs) Handles cmNotificationsRemoveTemplate.Click
         Call NotificationRemoveTemplate()
     End Sub
 
-    Private Sub cmnuAllTypes_Click(sender As Object, e As EventArgs)
+    Private Sub cmnuAllTypes_Click(sender As Object, e As EventArgs) Handles cmNotificationsAssignAll.Click
         Call NotificationAssignAll()
     End Sub
 
@@ -535,16 +535,16 @@ Partial Public Class frmStage
         End If
     End Sub
 
-    Private Sub cmnuAddDocument_Click(sender As Object, e As EventArgs)
+    Private Sub cmnuAddDocument_Click(sender As Object, e As EventArgs) Handles cmNotificationsAddDoc.Click
         Dim tsTemp As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
         Call NotificationAddDocument(tsTemp.Name)
     End Sub
 
-    Private Sub cmnuRemoveDocument_Click(sender As Object, e As EventArgs)
+    Private Sub cmnuRemoveDocument_Click(sender As Object, e As EventArgs) Handles cmNotificationsRemoveDoc.Click
         Call NotificationRemoveDocument()
     End Sub
 
-    Private Sub cmnuViewItem_Click(sender As Object, e As EventArgs)
+    Private Sub cmnuViewItem_Click(sender As Object, e As EventArgs) Handles cmNotificationsViewDoc.Click
         Call NotificationViewItem()
     End Sub
 

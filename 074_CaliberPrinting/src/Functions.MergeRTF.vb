@@ -16,8 +16,9 @@ Partial Public Module Functions
                 End If
             Next
             If bodies.Count = 0 Then Return ""
-            Dim sPath As String = Globals.gUserSettingsPath & "\temp\" & Guid.NewGuid.ToString & IIf(bAsWord, ".doc", ".rtf")
-            IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(sPath))
+            Dim sDir As String = Globals.gUserSettingsPath & "\temp\"
+            IO.Directory.CreateDirectory(sDir)
+            Dim sPath As String = sDir & Guid.NewGuid.ToString & IIf(bAsWord, ".doc", ".rtf")
             IO.File.WriteAllText(sPath, JoinRtf(bodies))
             Return sPath
         Catch ex As Exception

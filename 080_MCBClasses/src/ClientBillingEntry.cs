@@ -1,5 +1,5 @@
 #region Imports
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 #endregion
 
 namespace MCBClasses

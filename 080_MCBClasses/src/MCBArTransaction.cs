@@ -9,7 +9,7 @@ using System.Windows.Forms;
 using Common_Objects;
 using CaliberData;
 using AlmeVo;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using SharedObjects;
 #endregion
 

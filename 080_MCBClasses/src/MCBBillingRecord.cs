@@ -6,7 +6,7 @@ using System.Data;
 using System.Data.OleDb;
 using CaliberData;
 using Common_Objects;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using SharedObjects;
 using AlmeVo;
 

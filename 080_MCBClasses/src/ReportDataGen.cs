@@ -5,7 +5,7 @@ using System.Data;
 using System.Data.OleDb;
 using CaliberData;
 using AlmeVo;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using SharedObjects;
 
 namespace MCBClasses

@@ -67,9 +67,13 @@ namespace ErrorReporting
             ImageNotLoaded = 43,
             GeneratingStatementBlockedOut = 44,
             General = 45,
+            misc_batch_error = 46,
+            file_save_error = 47,
+            doc_cf_comparison_error = 48,
             Mark_Successful = MarkAllSuccessful,
             Attach_Document = AttachDocumentsToRecipientRecords,
-            MergeErrors = MergeDocuments
+            MergeErrors = MergeDocuments,
+            merge_error = MergeDocuments
         }
     }
 }

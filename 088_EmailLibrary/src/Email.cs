@@ -63,6 +63,9 @@ namespace EmailLibrary
         private SendGridFuncs _sendGridFuncs;
         private static volatile Tuple<string, string> _cached_SendGridApiKey;
 
+        /// <summary>Sends through SendGrid, the provider the other callers name.</summary>
+        public Email(ConnectionParameters _cp) : this(_cp, EmailProviders.SendGrid) { }
+
         public Email(ConnectionParameters _cp, EmailProviders _emailProvider)
         {
             _logger = LogService.GetLogger(GetType(), null);

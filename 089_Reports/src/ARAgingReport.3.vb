@@ -292,7 +292,7 @@ Partial Public Class ARAgingReport
                                             ' y=2 reads index 1 (Blank) and y=3 reads index 0, so
                                             ' lastCType becomes Unit.
                                             If mURD.URDColumns1.IndexOf(c) > 0 Then
-                                                lastCType = CType(mURD.URDColumns1.Item(mURD.URDColumns1.IndexOf(c) - 1), Global.CommonClasses.UserReportDefinition.URDCol).ColumnType
+                                                lastCType = CType(mURD.URDColumns1.Item(mURD.URDColumns1.IndexOf(c) - 1), UserReportDefinition.URDCol).ColumnType
                                                 If lastCType = UserReportDefinition.ColumnTypes.Blank Then
                                                     ' If only Blank columns precede the amount column,
                                                     ' the walk indexes below zero and throws. The
@@ -301,7 +301,7 @@ Partial Public Class ARAgingReport
                                                     Try
                                                         Dim y As Integer = 2
                                                         While lastCType = UserReportDefinition.ColumnTypes.Blank
-                                                            lastCType = CType(mURD.URDColumns1.Item(mURD.URDColumns1.IndexOf(c) - y), Global.CommonClasses.UserReportDefinition.URDCol).ColumnType
+                                                            lastCType = CType(mURD.URDColumns1.Item(mURD.URDColumns1.IndexOf(c) - y), UserReportDefinition.URDCol).ColumnType
                                                             y += 1
                                                         End While
                                                     Catch ex As Exception

@@ -93,7 +93,7 @@ Public Class ArchitecturalReport
             dataTablesDictionary.Add("@RequestTypes", dtRequestTypes)
 
             ' Params(8) declares nine slots, indices 0 through 8, one per procedure parameter.
-            Dim Params(8) As Data.OleDb.OleDbParameter
+            Dim Params(8) As System.Data.OleDb.OleDbParameter
 
             Params(0) = AlmeVo.BuildParam.BuildParam(System.Data.OleDb.OleDbType.Integer, ClientID, "@ClientID", ParameterDirection.Input, 0)
             Params(1) = AlmeVo.BuildParam.BuildParam(System.Data.OleDb.OleDbType.Integer, _userID, "@UserID", ParameterDirection.Input, 0)
@@ -424,9 +424,9 @@ Public Class ArchitecturalReport
 
         Dim ds As New DataSet
         Dim sSQL As String = ""
-        Dim params As Data.OleDb.OleDbParameter() = New ArrayList(New Data.OleDb.OleDbParameter() _
+        Dim params As System.Data.OleDb.OleDbParameter() = New ArrayList(New System.Data.OleDb.OleDbParameter() _
             {AlmeVo.BuildParam.BuildParam(System.Data.OleDb.OleDbType.Integer, ArchitecturalID, "@ArchitecturalID", ParameterDirection.Input, 0)} _
-        ).ToArray(GetType(Data.OleDb.OleDbParameter))
+        ).ToArray(GetType(System.Data.OleDb.OleDbParameter))
 
         If Not DT.ExecuteSPFill("[LoadArchitecturalStepActions]", params, "AA", ds, sSQL) Then
             MsgBox(sSQL, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)

@@ -38,7 +38,7 @@ Public Class BRItemsReport
     Public Overrides Function RunHTMLReport(ByRef erMsg As String) As Boolean
         MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "Shared.Report Execution", True)
 
-        Dim stopwatch = Stopwatch.StartNew()
+        Dim stopwatch = System.Diagnostics.Stopwatch.StartNew()
         Try
             Try
 
@@ -176,7 +176,7 @@ Public Class BRItemsReport
     Public Overrides Function RunReport(ByRef erMsg As String) As Boolean
         MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "Shared.Report Execution", True)
 
-        Dim stopwatch = Stopwatch.StartNew()
+        Dim stopwatch = System.Diagnostics.Stopwatch.StartNew()
         Try
 
             ' A new DataSet for each run keeps a repeated run from filling into the previous run's

@@ -40,7 +40,7 @@ Public Class BRPreviewReport
     ''' </summary>
     Public Overrides Function RunHTMLReport(ByRef erMsg As String) As Boolean
         MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "Shared.Report Execution", True)
-        Dim stopwatch = Stopwatch.StartNew()
+        Dim stopwatch = System.Diagnostics.Stopwatch.StartNew()
         Try
             Try
                 Dim sHTML As StringBuilder
@@ -223,7 +223,7 @@ Public Class BRPreviewReport
     Public Overrides Function RunReport(ByRef erMsg As String) As Boolean
         MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "Shared.Report Execution", True)
 
-        Dim stopwatch = Stopwatch.StartNew()
+        Dim stopwatch = System.Diagnostics.Stopwatch.StartNew()
 
 
         Try

@@ -245,10 +245,10 @@ Partial Public Class BudgetComparisonReportCC
                     ' then the per-column width. Here the income and expense sections are added
                     ' whether or not they have items, and no operating net income line follows
                     ' them.
-                    If Not AddPrimaryObjSection(mIncome, mFile, standardColWid, standardBudgetCol, colspan, , , hasPrimaryType, includeAdjust, includeBlank, erMsg) Then
+                    If Not AddPrimaryObjSection(mIncome, mFile, standardColWid, standardBudgetCol, colspan, Nothing, Nothing, hasPrimaryType, includeAdjust, includeBlank, erMsg) Then
                         Return False
                     End If
-                    If Not AddPrimaryObjSection(mExpense, mFile, standardColWid, standardBudgetCol, colspan, , , hasPrimaryType, includeAdjust, includeBlank, erMsg) Then
+                    If Not AddPrimaryObjSection(mExpense, mFile, standardColWid, standardBudgetCol, colspan, Nothing, Nothing, hasPrimaryType, includeAdjust, includeBlank, erMsg) Then
                         Return False
                     End If
                     ' The reserve block and its net income line appear only when at least one
@@ -257,20 +257,20 @@ Partial Public Class BudgetComparisonReportCC
                     If mReserveIncome.HasItems Or mReserveExpense.HasItems Then
                         mFile.Append("<tr><td>&nbsp;</td></tr>")
                         If mReserveIncome.HasItems Then
-                            If Not AddPrimaryObjSection(mReserveIncome, mFile, standardColWid, standardBudgetCol, colspan, , , hasPrimaryType, includeAdjust, includeBlank, erMsg) Then
+                            If Not AddPrimaryObjSection(mReserveIncome, mFile, standardColWid, standardBudgetCol, colspan, Nothing, Nothing, hasPrimaryType, includeAdjust, includeBlank, erMsg) Then
                                 Return False
                             End If
                         End If
                         If mReserveExpense.HasItems Then
-                            If Not AddPrimaryObjSection(mReserveExpense, mFile, standardColWid, standardBudgetCol, colspan, , , hasPrimaryType, includeAdjust, includeBlank, erMsg) Then
+                            If Not AddPrimaryObjSection(mReserveExpense, mFile, standardColWid, standardBudgetCol, colspan, Nothing, Nothing, hasPrimaryType, includeAdjust, includeBlank, erMsg) Then
                                 Return False
                             End If
                         End If
-                        AddNetIncomeLine(mFile, mReserveIncome, mReserveExpense, "Reserve Net Income")
+                        AddNetIncomeLine(mFile, mReserveIncome, mReserveExpense, "Reserve Net Income", Nothing)
                     End If
 
                     mFile.Append("<tr><td>&nbsp;</td></tr>")
-                    AddTotalNetIncomeLine(mFile, mIncome, mExpense, mReserveIncome, mReserveExpense)
+                    AddTotalNetIncomeLine(mFile, mIncome, mExpense, mReserveIncome, mReserveExpense, Nothing)
                     mFile.Append("</td></tr></table>")
                     mFile.Append("</td></tr></table>")
                     mFile.Append(vbCrLf)
@@ -352,38 +352,38 @@ Partial Public Class BudgetComparisonReportCC
                     ' In the fixed layout, empty income or expense sections are skipped entirely.
                     ' The operating net income line is written either way.
                     If mIncome.HasItems Then
-                        If Not AddPrimaryObjSection(mIncome, mFile, standardBudgetCol, standardBlankCol, colspan, , , hasPrimaryType, includeAdjust, includeBlank, erMsg) Then
+                        If Not AddPrimaryObjSection(mIncome, mFile, standardBudgetCol, standardBlankCol, colspan, Nothing, Nothing, hasPrimaryType, includeAdjust, includeBlank, erMsg) Then
                             Return False
                         End If
                     End If
                     If mExpense.HasItems Then
-                        If Not AddPrimaryObjSection(mExpense, mFile, standardBudgetCol, standardBlankCol, colspan, , , hasPrimaryType, includeAdjust, includeBlank, erMsg) Then
+                        If Not AddPrimaryObjSection(mExpense, mFile, standardBudgetCol, standardBlankCol, colspan, Nothing, Nothing, hasPrimaryType, includeAdjust, includeBlank, erMsg) Then
                             Return False
                         End If
                     End If
 
-                    AddNetIncomeLine(mFile, mIncome, mExpense, "Operating Net Income")
+                    AddNetIncomeLine(mFile, mIncome, mExpense, "Operating Net Income", Nothing)
 
                     If mReserveIncome.HasItems Or mReserveExpense.HasItems Then
                         mFile.Append("<tr><td>&nbsp;</td></tr>")
                         If mReserveIncome.HasItems Then
-                            If Not AddPrimaryObjSection(mReserveIncome, mFile, standardBudgetCol, standardBlankCol, colspan, , , hasPrimaryType, includeAdjust, includeBlank, erMsg) Then
+                            If Not AddPrimaryObjSection(mReserveIncome, mFile, standardBudgetCol, standardBlankCol, colspan, Nothing, Nothing, hasPrimaryType, includeAdjust, includeBlank, erMsg) Then
                                 Return False
                             End If
                         End If
                         If mReserveExpense.HasItems Then
-                            If Not AddPrimaryObjSection(mReserveExpense, mFile, standardBudgetCol, standardBlankCol, colspan, , , hasPrimaryType, includeAdjust, includeBlank, erMsg) Then
+                            If Not AddPrimaryObjSection(mReserveExpense, mFile, standardBudgetCol, standardBlankCol, colspan, Nothing, Nothing, hasPrimaryType, includeAdjust, includeBlank, erMsg) Then
                                 Return False
                             End If
                         End If
-                        AddNetIncomeLine(mFile, mReserveIncome, mReserveExpense, "Reserve Net Income")
+                        AddNetIncomeLine(mFile, mReserveIncome, mReserveExpense, "Reserve Net Income", Nothing)
                         ' The spacer row here keeps the reserve block separated from the total
                         ' line that follows.
                         mFile.Append("<tr><td>&nbsp;</td></tr>")
                     End If
 
 
-                    AddTotalNetIncomeLine(mFile, mIncome, mExpense, mReserveIncome, mReserveExpense)
+                    AddTotalNetIncomeLine(mFile, mIncome, mExpense, mReserveIncome, mReserveExpense, Nothing)
                     mFile.Append("<tr><td>&nbsp;</td></tr>")
                     mFile.Append("</td></tr></table>")
                     mFile.Append("</td></tr></table>")

@@ -241,15 +241,15 @@ Partial Public Class BudgetComparisonReportCC
             ' one cell and Both writes two. A value matching none of them writes no cell at
             ' all. The header must follow the same setting.
             Select Case mVarianceType
-                Case Budgets.Reports.BudgetComparisonReport.VarianceTypes.Amount
+                Case BudgetComparisonReport.VarianceTypes.Amount
                     HTML.Append("<td class=""grand"" align=""right"">")
                     HTML.Append(CurrencyHelper.IFormatCurrency((PrimObjIncome.GrandVarianceTotal - PrimObjExpense.GrandVarianceTotal) + PrimObjResIncome.GrandVarianceTotal - PrimObjResExpense.GrandVarianceTotal, mUseCondensedCurrencyFormatting))
                     HTML.Append("</td>")
-                Case Budgets.Reports.BudgetComparisonReport.VarianceTypes.Percent
+                Case BudgetComparisonReport.VarianceTypes.Percent
                     HTML.Append("<td class=""grand"" align=""right"">")
                     HTML.Append(varPercent)
                     HTML.Append("</td>")
-                Case Budgets.Reports.BudgetComparisonReport.VarianceTypes.Both
+                Case BudgetComparisonReport.VarianceTypes.Both
                     HTML.Append("<td class=""grand"" align=""right"">")
                     HTML.Append(CurrencyHelper.IFormatCurrency((PrimObjIncome.GrandVarianceTotal - PrimObjExpense.GrandVarianceTotal) + PrimObjResIncome.GrandVarianceTotal - PrimObjResExpense.GrandVarianceTotal, mUseCondensedCurrencyFormatting))
                     HTML.Append("</td>")
@@ -296,15 +296,15 @@ Partial Public Class BudgetComparisonReportCC
             ' This uses the same cell-count rule as the period variance. Both blocks must stay
             ' in step with each other and with the header.
             Select Case mVarianceType
-                Case Budgets.Reports.BudgetComparisonReport.VarianceTypes.Amount
+                Case BudgetComparisonReport.VarianceTypes.Amount
                     HTML.Append("<td class=""grand"" align=""right"">")
                     HTML.Append(CurrencyHelper.IFormatCurrency((PrimObjIncome.GrandYTDVarianceTotal - PrimObjExpense.GrandYTDVarianceTotal) + PrimObjResIncome.GrandYTDVarianceTotal - PrimObjResExpense.GrandYTDVarianceTotal, mUseCondensedCurrencyFormatting))
                     HTML.Append("</td>")
-                Case Budgets.Reports.BudgetComparisonReport.VarianceTypes.Percent
+                Case BudgetComparisonReport.VarianceTypes.Percent
                     HTML.Append("<td class=""grand"" align=""right"">")
                     HTML.Append(varPercent)
                     HTML.Append("</td>")
-                Case Budgets.Reports.BudgetComparisonReport.VarianceTypes.Both
+                Case BudgetComparisonReport.VarianceTypes.Both
                     HTML.Append("<td class=""grand"" align=""right"">")
                     HTML.Append(CurrencyHelper.IFormatCurrency((PrimObjIncome.GrandYTDVarianceTotal - PrimObjExpense.GrandYTDVarianceTotal) + PrimObjResIncome.GrandYTDVarianceTotal - PrimObjResExpense.GrandYTDVarianceTotal, mUseCondensedCurrencyFormatting))
                     HTML.Append("</td>")

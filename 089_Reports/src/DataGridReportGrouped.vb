@@ -6,7 +6,6 @@ Imports SharedObjects
 Imports SharedObjects.Functions
 Imports CommonClasses
 Imports Caliber.Base.EventArgs
-Imports Delinquency.Globals
 
 Imports Caliber.Base
 Imports CommonObjects

@@ -71,7 +71,7 @@ Public Class DataGridReportGroupedWithDetailLine
 
     Public Overrides ReadOnly Property ReportName() As String
         Get
-            Return CO.FilterFilename(mReportTitle)
+            Return Functions.FilterFilename(mReportTitle)
         End Get
     End Property
 

@@ -5,7 +5,7 @@ Imports ControlsLib
 Imports System.Windows.Forms
 Imports System.ComponentModel
 Imports SharedObjects
-Public Module Globals
+Partial Public Module Globals
 
 
     Private gDT As CaliberData.Data

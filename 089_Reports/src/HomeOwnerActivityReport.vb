@@ -185,9 +185,9 @@ Public Class HomeownerActivityReport
          Dim TotPayments As Decimal
          Dim TotAdj As Decimal
          Dim TotBal As Decimal
-         Dim Rows() As Data.DataRow
+         Dim Rows() As System.Data.DataRow
          Dim iCurr As Integer
-         Dim dr As Data.DataRow
+         Dim dr As System.Data.DataRow
          Dim lAddThis As Boolean
          Dim sAcctNumber As String
 

@@ -505,7 +505,7 @@ Public Class HomeownerActivityReportDetail
                     sb.Append(" document.all.lClose.style.visibility = ""visible"";")
                     sb.Append("}")
                     sb.Append("</script> </head><body>")
-                    sb.Append(BuildStyleSection(mURD))
+                    sb.Append(BuildStyleSection(mURD, True))
                     sb.Append("<table width = ""100%"" border = ""0"">")
                     sb.Append(ControlChars.NewLine)
                     sb.Append("<tr><td><table width=""100%"" class=""bodyStyle"" border=""0"" cellspacing=""0"" cellpadding=""0"">")

@@ -64,7 +64,7 @@ Public Class HomeownerActivityReportDetailCC
             If mCostCenterName = "" Then
                 Dim arParams As New ArrayList
                 arParams.Add(BuildParam(OleDb.OleDbType.Integer, mCostCenterID, "@CostCenterID"))
-                Dim objParamArray As Data.OleDb.OleDbParameter() = arParams.ToArray(GetType(Data.OleDb.OleDbParameter))
+                Dim objParamArray As System.Data.OleDb.OleDbParameter() = arParams.ToArray(GetType(System.Data.OleDb.OleDbParameter))
                 Dim sErMsg As String = ""
                 If Not DT.ExecuteSPScalarObject("[GetCostCenterName]", objParamArray, mCostCenterName, sErMsg) Then
                     Exit Sub
@@ -76,7 +76,7 @@ Public Class HomeownerActivityReportDetailCC
     Public Overrides Function RunReport(ByRef erMsg As String) As Boolean
         Using mos As New MethodTimeLogger(MethodInfo.GetCurrentMethod(), "Shared.Report Execution")
             Try
-                Dim objParamArray As Data.OleDb.OleDbParameter()
+                Dim objParamArray As System.Data.OleDb.OleDbParameter()
                 mDS = New DataSet
                 Dim arParams As New ArrayList
                 Dim sSQL As String = ""
@@ -102,7 +102,7 @@ Public Class HomeownerActivityReportDetailCC
                     arParams.Add(BuildParam(OleDb.OleDbType.Integer, iTAcctID, "@TAcctID"))
                     arParams.Add(BuildParam(OleDb.OleDbType.Integer, mCostCenterID, "@CostCenterID"))
 
-                    objParamArray = arParams.ToArray(GetType(Data.OleDb.OleDbParameter))
+                    objParamArray = arParams.ToArray(GetType(System.Data.OleDb.OleDbParameter))
 
                     Dim dsData As DataSet = New DataSet
                     If Not DT.ExecuteSPFill("[RPT_GetHomeownerActivityReportDataDetailSummCC]", objParamArray, "Data" & iTAcctID, dsData, erMsg) Then
@@ -119,7 +119,7 @@ Public Class HomeownerActivityReportDetailCC
                     arParams.Add(BuildParam(OleDb.OleDbType.Integer, iTAcctID, "@TAcctID"))
                     arParams.Add(BuildParam(OleDb.OleDbType.Integer, mCostCenterID, "@CostCenterID"))
 
-                    objParamArray = arParams.ToArray(GetType(Data.OleDb.OleDbParameter))
+                    objParamArray = arParams.ToArray(GetType(System.Data.OleDb.OleDbParameter))
 
                     Dim dsDataDetail As DataSet = New DataSet
                     If Not DT.ExecuteSPFill("[RPT_GetHomeownerActivityReportDataDetailCC]", objParamArray, "DataDetail", dsDataDetail, erMsg) Then
@@ -168,7 +168,7 @@ Public Class HomeownerActivityReportDetailCC
                 Else
                     Dim arParamsCC As New ArrayList
                     arParamsCC.Add(BuildParam(OleDb.OleDbType.Integer, mCostCenterID, "@CostCenterID"))
-                    Dim objParamArrayCC As Data.OleDb.OleDbParameter() = arParamsCC.ToArray(GetType(Data.OleDb.OleDbParameter))
+                    Dim objParamArrayCC As System.Data.OleDb.OleDbParameter() = arParamsCC.ToArray(GetType(System.Data.OleDb.OleDbParameter))
                     If Not DT.ExecuteSPScalarObject("[GetCostCenterName]", objParamArrayCC, mCostCenterName, erMsg) Then
                         Return False
                     End If

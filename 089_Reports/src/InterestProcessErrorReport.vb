@@ -177,7 +177,7 @@ Public Class InterestProcessErrorReport
         sbTable.AppendLine("</tr>" & vbNewLine)
         sbTable.AppendLine("</thead>")
 
-        For Each err In errors
+        For Each err As ClientInterestProcessErrorResult In errors
             sbTable.AppendLine("<tr>" & vbNewLine)
             sbTable.AppendLine("<td>")
             ' A ClientID of zero or less renders an empty cell instead of a lookup.

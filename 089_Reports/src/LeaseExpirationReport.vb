@@ -282,13 +282,13 @@ Public Class LeaseExpirationReport
                     ' adds 2700.00. Frequencies not listed here add nothing, so they never reach
                     ' the Annual Amount column.
                     Select Case iFrequency
-                        Case Enums.BillingFrequency.Monthly
+                        Case Enums.Frequencies.Monthly
                             UnitAnnual += (aRate * 12)
-                        Case Enums.BillingFrequency.Quarterly
+                        Case Enums.Frequencies.Quarterly
                             UnitAnnual += (aRate * 4)
-                        Case Enums.BillingFrequency.SemiAnnually
+                        Case Enums.Frequencies.SemiAnnually
                             UnitAnnual += (aRate * 2)
-                        Case Enums.BillingFrequency.Annually
+                        Case Enums.Frequencies.Annually
                             UnitAnnual += (aRate)
                         Case Else
                             ' one time and ??
@@ -642,13 +642,13 @@ Public Class LeaseExpirationReport
                         Dim iFrequency As Integer = xNullFunctions.iNull(drSub.Item("Frequency"), 0)
 
                         Select Case iFrequency
-                            Case Enums.BillingFrequency.Monthly
+                            Case Enums.Frequencies.Monthly
                                 UnitAnnual += (aRate * 12)
-                            Case Enums.BillingFrequency.Quarterly
+                            Case Enums.Frequencies.Quarterly
                                 UnitAnnual += (aRate * 4)
-                            Case Enums.BillingFrequency.SemiAnnually
+                            Case Enums.Frequencies.SemiAnnually
                                 UnitAnnual += (aRate * 2)
-                            Case Enums.BillingFrequency.Annually
+                            Case Enums.Frequencies.Annually
                                 UnitAnnual += (aRate)
                             Case Else
                                 ' one time and ??

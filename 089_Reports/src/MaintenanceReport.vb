@@ -50,7 +50,7 @@ Public Class MaintenanceReport
     ''' <summary>
     ''' Used when the caller leaves sortOrder out.
     ''' </summary>
-    Private _sortOrder As Common_Objects.ViewerSettings.DateSortOption = DateSortOption.Started
+    Private _sortOrder As Common_Objects.ViewerSettings.DateSortOption = DateSortOption.Desc
     ''' <summary>
     ''' Only stores the filters; nothing is read from the database until RunReport.
     ''' </summary>
@@ -82,7 +82,7 @@ Public Class MaintenanceReport
            ByVal ShowNonBoardOK As Boolean,
            ByVal ShowLatestActionOnly As Boolean,
            ByVal IncludePics As Boolean,
-           Optional sortOrder As DateSortOption = DateSortOption.Started)
+           Optional sortOrder As DateSortOption = DateSortOption.Desc)
         MyBase.New(_cp, ReportTypes.MaintenanceReport)
         Me.ClientID = iClientID
         Me._refType = refType

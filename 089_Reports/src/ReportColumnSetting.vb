@@ -14,6 +14,10 @@ Public Class ReportColumnSetting
         ColumnHeader
         ColumnData
         ColumnTotal
+        ' The names the options form and the style builder give these sections: the td.header
+        ' rule the builder writes for AllSection styles the title rows.
+        ColumnTotals = ColumnTotal
+        AllSection = TitleArea
 
     End Enum
     Private mID As Integer = 0

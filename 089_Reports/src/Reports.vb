@@ -251,7 +251,7 @@ Public Class FineReport
 
             Try
 
-                Dim sb As New Text.StringBuilder
+                Dim sb As New System.Text.StringBuilder
 
                 sb.Append("<!DOCTYPE html PUBLIC ""-//W3C//DTD XHTML 1.0 Transitional//EN"" ""http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd"">")
                 sb.Append("<html xmlns=""http://www.w3.org/1999/xhtml"">")

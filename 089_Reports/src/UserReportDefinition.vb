@@ -2204,5 +2204,16 @@ Public Class UserReportDefinition
         FamilyMember2
         HomeownerBirthDate2
         PreferredLanguage
+        ' Names the aging reports test columns against that no member above stands for.
+        ARAgingOwner
+        CapitalStatus
+        ARAgingMonitoringGroupName
+        ARAgingMonitoringGroupCode
+        ARAgingDetailTransaction
+        ARAgingDetailTAcctUnitNumber
+        ARAgingDetailTAcctUnitAddress
+        ARAgingDetailDescription
+        ARAgingDetailBalance
+        ARAgingDetailAmount
     End Enum
 End Class

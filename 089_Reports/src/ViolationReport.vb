@@ -48,7 +48,7 @@ Public Class ViolationReport
     Private _showLastStatusChangeOrLetter As Boolean = False
     Private _showLastActionPerson As Boolean = False
     Private _showUnitNumber As Boolean = False
-    Private _sortOrder As DateSortOption = DateSortOption.CreatedDate
+    Private _sortOrder As DateSortOption = DateSortOption.Desc
 
     Public Sub New(ByVal _cp As ConnectionParameters,
                    ByVal iClientID As Integer,
@@ -78,7 +78,7 @@ Public Class ViolationReport
                    ByVal showLastStatusChangeOrLetter As Boolean,
                    ByVal showLastActionPerson As Boolean,
                    ByVal showUnitNumber As Boolean,
-                   Optional ByVal sortOrder As DateSortOption = DateSortOption.CreatedDate)
+                   Optional ByVal sortOrder As DateSortOption = DateSortOption.Desc)
 
         MyBase.New(_cp, ReportTypes.sbTitle)
         Me.ClientID = iClientID

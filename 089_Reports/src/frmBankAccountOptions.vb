@@ -80,7 +80,7 @@ Public Class frmBankAccountOptions
         End Get
     End Property
 
-    Public Sub New(ClientID As Integer, BankStatements As Boolean, ReconReports As Boolean, statementAccounts As String, reconAccounts As String, bShowIncludeAttachments As Boolean, bIncludeAttachmentsValue As Boolean)
+    Public Sub New(ClientID As Integer, BankStatements As Boolean, ReconReports As Boolean, Optional statementAccounts As String = "", Optional reconAccounts As String = "", Optional bShowIncludeAttachments As Boolean = False, Optional bIncludeAttachmentsValue As Boolean = False)
         InitializeComponent()
 
         Me.Icon = SharedObjects.Globals.Favicon

@@ -9,6 +9,8 @@ using System.Windows.Forms;
 
 namespace DevExpress.Utils
 {
+    /// <summary>When a grid cell's editor opens: on mouse down, mouse up, a click ...</summary>
+    public enum EditorShowMode { Default = 0, MouseDown, MouseUp, Click, MouseDownFocused }
     public enum DefaultBoolean { True = 0, False = 1, Default = 2 }
     public enum HorzAlignment { Default = 0, Near = 1, Center = 2, Far = 3 }
     public enum VertAlignment { Default = 0, Top = 1, Center = 2, Bottom = 3 }

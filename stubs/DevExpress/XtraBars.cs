@@ -204,6 +204,9 @@ namespace DevExpress.XtraBars
         internal readonly ToolStrip Strip = new ToolStrip { GripStyle = ToolStripGripStyle.Hidden, Dock = System.Windows.Forms.DockStyle.Top };
         public Bar() { ItemLinks = new BarItemLinkCollection(this); }
         public Bar(BarManager manager) : this() { Manager = manager; }
+        /// <summary>Where and how large the bar stands when floated (the bars here stay docked).</summary>
+        public Point FloatLocation { get; set; }
+        public Size FloatSize { get; set; }
         public Bar(BarManager manager, string name) : this(manager) { BarName = name; Text = name; }
         public string BarName { get; set; } = "";
         public string Text { get; set; } = "";
@@ -236,9 +239,20 @@ namespace DevExpress.XtraBars
     {
         public LinkPersistInfo(BarItem item) { Item = item; }
         public LinkPersistInfo(BarItem item, bool beginGroup) { Item = item; BeginGroup = beginGroup; }
+        /// <summary>The designer's full form: the link's own caption and width are taken only where userDefine names them.</summary>
+        public LinkPersistInfo(BarLinkUserDefines userDefine, BarItem item, string caption, bool beginGroup, bool visible, bool mostRecentlyUsed, int width, System.Drawing.Image glyph, BarItemPaintStyle paintStyle, string keyTip, string dropDownKeyTip)
+        {
+            Item = item; BeginGroup = beginGroup; UserDefine = userDefine; Visible = visible;
+            if ((userDefine & BarLinkUserDefines.Caption) != 0 && item != null) item.Caption = caption;
+            if ((userDefine & BarLinkUserDefines.PaintStyle) != 0 && item != null) item.PaintStyle = paintStyle;
+        }
+        public BarLinkUserDefines UserDefine { get; }
+        public bool Visible { get; } = true;
         public BarItem Item { get; }
         public bool BeginGroup { get; set; }
     }
+
+    [Flags] public enum BarLinkUserDefines { None = 0, Caption = 1, Glyph = 2, PaintStyle = 4, Width = 8, KeyTip = 16, DropDownKeyTip = 32 }
 
     public class LinksInfo : List<LinkPersistInfo>
     {
@@ -338,9 +352,15 @@ namespace DevExpress.XtraBars
         public SuperToolTip SuperTip { get; set; }
         public string Description { get; set; }
         public Image LargeGlyph { get; set; }
+        /// <summary>The shortcut text a menu link shows beside its caption.</summary>
+        public string ShortcutKeyDisplayString { get => shortcutText; set { shortcutText = value; Update(); } }
+        string shortcutText;
         public BarItemLink[] LinksArray => Links.ToArray();
         public string Caption { get => caption; set { caption = value ?? ""; Update(); } }
         public string Hint { get => hint; set { hint = value ?? ""; Update(); } }
+        /// <summary>The name accessibility tools read for the item's shown links.</summary>
+        public string AccessibleName { get => accessibleName; set { accessibleName = value; Update(); } }
+        string accessibleName;
         public bool Enabled { get => enabled; set { enabled = value; Update(); } }
         public Image Glyph { get => glyph; set { glyph = value; Update(); } }
         public BarItemVisibility Visibility { get => visibility; set { visibility = value; Update(); } }
@@ -357,7 +377,8 @@ namespace DevExpress.XtraBars
         {
             var t = link.ToolItem;
             if (t == null) return;
-            t.Text = caption; t.ToolTipText = hint; t.Enabled = enabled; t.Image = glyph;
+            t.Text = caption; t.ToolTipText = hint; t.Enabled = enabled; t.Image = glyph; t.AccessibleName = accessibleName;
+            if (t is ToolStripMenuItem mi) mi.ShortcutKeyDisplayString = shortcutText;
             t.Visible = visibility != BarItemVisibility.Never;
             t.Alignment = Alignment == BarItemLinkAlignment.Right ? ToolStripItemAlignment.Right : ToolStripItemAlignment.Left;
             if (link.Separator != null) link.Separator.Visible = t.Visible;

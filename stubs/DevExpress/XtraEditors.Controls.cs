@@ -10,7 +10,7 @@ using DevExpress.Utils;
 
 namespace DevExpress.XtraEditors.Controls
 {
-    public enum ButtonPredefines { Glyph = 0, Ellipsis, Down, Up, Left, Right, Plus, Minus, Redo, Undo, Close, OK, Delete, Clear, Search, Separator, Combo, DropDown, SpinUp, SpinDown, SpinLeft, SpinRight }
+    public enum ButtonPredefines { Glyph = 0, Ellipsis, Down, Up, Left, Right, Plus, Minus, Redo, Undo, Close, OK, Delete, Clear, Search, Separator, Combo, DropDown, SpinUp, SpinDown, SpinLeft, SpinRight, DateTimeNavigators, Default }
     public enum EditValueChangedFiringMode { Default = 0, Buffered = 1 }
     public enum TextEditStyles { Standard = 0, DisableTextEditor = 1, HideTextEditor = 2 }
     public enum BorderStyles { Default = 0, NoBorder, Simple, Flat, HotFlat, UltraFlat, Style3D, Office2003 }

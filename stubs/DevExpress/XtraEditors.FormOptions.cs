@@ -13,6 +13,7 @@ namespace DevExpress.XtraEditors
         readonly Form form;
         public FormIconOptions(Form form) { this.form = form; }
         public Icon Icon { get => form.Icon; set => form.Icon = value; }
+        public bool ShowIcon { get => form.ShowIcon; set => form.ShowIcon = value; }
         public Image Image { get; set; }
     }
 }

@@ -129,6 +129,21 @@ namespace DevExpress.XtraEditors.Repository
             for (int i = 0; i < rows.Count; i++) if (Equals(ValueOf(rows[i]), value)) return i;
             return -1;
         }
+        /// <summary>One column per property of the data source's rows.</summary>
+        public void PopulateColumns()
+        {
+            Columns.Clear();
+            var rows = Rows();
+            if (rows.Count == 0 && dataSource is System.Data.DataTable t) { foreach (System.Data.DataColumn c in t.Columns) Columns.Add(new LookUpColumnInfo(c.ColumnName)); return; }
+            if (rows.Count == 0) return;
+            foreach (PropertyDescriptor p in TypeDescriptor.GetProperties(rows[0])) Columns.Add(new LookUpColumnInfo(p.Name));
+        }
+        /// <summary>The row whose value member holds the key (null: none).</summary>
+        public object GetDataSourceRowByKeyValue(object keyValue)
+        {
+            int i = IndexOfValue(keyValue);
+            return i < 0 ? null : Rows()[i];
+        }
         /// <summary>The index of the first row whose field holds the value (-1: none).</summary>
         public int GetDataSourceRowIndex(string fieldName, object value)
         {

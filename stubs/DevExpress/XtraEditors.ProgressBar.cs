@@ -14,7 +14,14 @@ namespace DevExpress.XtraEditors.Repository
         public int Maximum { get => maximum; set { maximum = value; OnPropertiesChanged(); } }
         public int Step { get; set; } = 10;
         public bool ShowTitle { get; set; }
+        /// <summary>Solid or broken (block) bar; WinForms' bar draws blocks either way.</summary>
+        public DevExpress.XtraEditors.Controls.ProgressViewStyle ProgressViewStyle { get; set; }
     }
+}
+
+namespace DevExpress.XtraEditors.Controls
+{
+    public enum ProgressViewStyle { Broken, Solid }
 }
 
 namespace DevExpress.XtraEditors

@@ -39,12 +39,17 @@ namespace DevExpress.XtraEditors.Repository
         public RepositoryItemRadioGroup() { Items.Changed += (s, e) => OnPropertiesChanged(); }
         public override string EditorTypeName => "RadioGroup";
         public RadioGroupItemCollection Items { get; } = new RadioGroupItemCollection();
+        RadioGroupItemsLayout itemsLayout;
+        /// <summary>Flow sets the buttons side by side (wrapping at the edge); Default and Columns stack them.</summary>
+        public RadioGroupItemsLayout ItemsLayout { get => itemsLayout; set { itemsLayout = value; OnPropertiesChanged(); } }
         public override BaseEdit CreateEditor() { var e = new RadioGroup(); e.Properties.Assign(this); return e; }
     }
 }
 
 namespace DevExpress.XtraEditors
 {
+    public enum RadioGroupItemsLayout { Default = 0, Columns, Flow }
+
     /// <summary>A column of radio buttons, one per item. SelectedIndex is the checked button; the EditValue is
     /// that item's Value. The index is kept on its own, so items may share one Value.</summary>
     public class RadioGroup : BaseEdit
@@ -94,6 +99,9 @@ namespace DevExpress.XtraEditors
         {
             base.OnPropertiesChanged();
             if (panel == null) return;
+            bool flow = Properties.ItemsLayout == RadioGroupItemsLayout.Flow;
+            panel.FlowDirection = flow ? FlowDirection.LeftToRight : FlowDirection.TopDown;
+            panel.WrapContents = flow;
             panel.Controls.Clear();
             for (int i = 0; i < Properties.Items.Count; i++)
             {

@@ -86,6 +86,7 @@ namespace DevExpress.XtraEditors.Repository
         public RepositoryItemTextEdit() { Mask = new MaskProperties(this); }
         public override string EditorTypeName => "TextEdit";
         public MaskProperties Mask { get; }
+        public DefaultBoolean AllowNullInput { get; set; }
         public int MaxLength { get => maxLength; set { maxLength = value; OnPropertiesChanged(); } }
         public CharacterCasing CharacterCasing { get => casing; set { casing = value; OnPropertiesChanged(); } }
         public char PasswordChar { get => passwordChar; set { passwordChar = value; OnPropertiesChanged(); } }
@@ -190,7 +191,7 @@ namespace DevExpress.XtraEditors.Repository
         }
     }
 
-    public enum CalendarView { Default = 0, Classic, Vista, TouchUI }
+    public enum CalendarView { Default = 0, Classic, Vista, TouchUI, Fluent }
     public enum VistaCalendarViewStyle { Default = 0, MonthView = 1, YearView = 2, YearsGroupView = 4, CenturyView = 8 }
 
     public class RepositoryItemDateEdit : RepositoryItemPopupBase
@@ -304,6 +305,8 @@ namespace DevExpress.XtraEditors.Repository
         public CheckStyles CheckStyle { get; set; }
         public HorzAlignment GlyphAlignment { get; set; }
         public VertAlignment GlyphVAlignment { get; set; }
+        /// <summary>The newer name of GlyphVAlignment.</summary>
+        public VertAlignment GlyphVerticalAlignment { get => GlyphVAlignment; set => GlyphVAlignment = value; }
         public int RadioGroupIndex { get; set; } = -1;
         public event EventHandler CheckedChanged;
         public event EventHandler CheckStateChanged;

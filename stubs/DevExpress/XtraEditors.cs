@@ -57,6 +57,8 @@ namespace DevExpress.XtraEditors
             SetStyle(ControlStyles.Selectable, true);
         }
         protected virtual RepositoryItem CreateRepositoryItem() => new RepositoryItem();
+        /// <summary>The bar manager the form's designer names for the editor's menus.</summary>
+        public System.ComponentModel.Component MenuManager { get; set; }
         public RepositoryItem Properties => properties;
         public virtual string EditorTypeName => properties.EditorTypeName;
         public event EventHandler EditValueChanged;
@@ -434,6 +436,7 @@ namespace DevExpress.XtraEditors
     public class DateEdit : PopupBaseEdit
     {
         public DateEdit() { }
+        public bool UpdateSelectionWhenNavigating { get; set; }
         protected override RepositoryItem CreateRepositoryItem() => new RepositoryItemDateEdit();
         public new RepositoryItemDateEdit Properties => (RepositoryItemDateEdit)base.Properties;
         public event EventHandler DateTimeChanged;
@@ -909,6 +912,13 @@ namespace DevExpress.XtraEditors
         public virtual object SelectedItem { get => box.SelectedItem; set => box.SelectedItem = value; }
         public string DisplayMember { get; set; }
         public string ValueMember { get; set; }
+        object dataSource;
+        /// <summary>A list whose elements become the items (each element is an item's value); setting it replaces the items.</summary>
+        public object DataSource
+        {
+            get => dataSource;
+            set { dataSource = value; Items.Clear(); if (value is System.Collections.IEnumerable list) foreach (var o in list) Items.Add(o); }
+        }
         protected virtual void OnItemCheck(ItemCheckEventArgs e) => ItemCheck?.Invoke(this, e);
         protected virtual void OnSelectedIndexChanged(EventArgs e) => SelectedIndexChanged?.Invoke(this, e);
         public CheckState GetItemCheckState(int index) => Items[index].CheckState;

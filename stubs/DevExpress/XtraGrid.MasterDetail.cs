@@ -18,12 +18,23 @@ namespace DevExpress.XtraGrid.Views.Grid
     }
     public delegate void CustomMasterRowEventHandler(object sender, CustomMasterRowEventArgs e);
 
+    /// <summary>Asks for the caption of a master row's detail; RelationName comes in as the relation's name.</summary>
+    public class MasterRowGetRelationNameEventArgs : CustomMasterRowEventArgs
+    {
+        public MasterRowGetRelationNameEventArgs(int rowHandle, int relationIndex, string relationName) : base(rowHandle, relationIndex) { RelationName = relationName; }
+        public string RelationName { get; set; }
+    }
+    public delegate void MasterRowGetRelationNameEventHandler(object sender, MasterRowGetRelationNameEventArgs e);
+
     public partial class GridView
     {
         readonly Dictionary<Tuple<int, int>, GridView> detailViews = new Dictionary<Tuple<int, int>, GridView>();
         Form detailWindow;
         public event CustomMasterRowEventHandler MasterRowExpanded;
         public event CustomMasterRowEventHandler MasterRowCollapsed;
+        public event MasterRowGetRelationNameEventHandler MasterRowGetRelationDisplayCaption;
+        /// <summary>For a detail view: the relation whose rows it shows.</summary>
+        public string LevelName { get; internal set; } = "";
 
         DataRelation Relation(int rowHandle, int relationIndex)
         {
@@ -66,7 +77,11 @@ namespace DevExpress.XtraGrid.Views.Grid
             if (GridControl != null) detailWindow.Location = GridControl.PointToScreen(new Point(0, GridControl.Height));
             detailWindow.Controls.Add(grid);
             detailWindow.FormClosed += (s, e) => { if (detailViews.Remove(key)) MasterRowCollapsed?.Invoke(this, new CustomMasterRowEventArgs(rowHandle, relationIndex)); };
+            view.LevelName = rel.RelationName;
             detailViews[key] = view;
+            var caption = new MasterRowGetRelationNameEventArgs(rowHandle, relationIndex, rel.RelationName);
+            MasterRowGetRelationDisplayCaption?.Invoke(this, caption);
+            detailWindow.Text = caption.RelationName;
             detailWindow.Show(GridControl?.FindForm());
             MasterRowExpanded?.Invoke(this, new CustomMasterRowEventArgs(rowHandle, relationIndex));
         }

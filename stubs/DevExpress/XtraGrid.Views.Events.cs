@@ -29,6 +29,14 @@ namespace DevExpress.XtraGrid.Views.Base
         public string ErrorText { get; set; } = "";
     }
     public delegate void ValidateRowEventHandler(object sender, ValidateRowEventArgs e);
+
+    /// <summary>Names the column an event is about (a width change ...).</summary>
+    public class ColumnEventArgs : EventArgs
+    {
+        public ColumnEventArgs(GridColumn column) { Column = column; }
+        public GridColumn Column { get; }
+    }
+    public delegate void ColumnEventHandler(object sender, ColumnEventArgs e);
 }
 
 namespace DevExpress.XtraGrid.Views.Grid

@@ -27,6 +27,10 @@ namespace DevExpress.XtraGrid.Views.Base
     {
         public GridControl GridControl { get; set; }
         public string Name { get; set; } = "";
+        /// <summary>Whether a change to a detail view's layout is copied to the other views of its level.</summary>
+        public bool SynchronizeClones { get; set; } = true;
+        /// <summary>Adds a column for each field of the data source (column views).</summary>
+        public void PopulateColumns() { if (this is ColumnView cv) cv.PopulateColumns(); }
         public object Tag { get; set; }
         public bool Editable => this is ColumnView cv && cv.OptionsBehavior.Editable && !cv.OptionsBehavior.ReadOnly;
         public event EventHandler DataSourceChanged;
@@ -98,6 +102,9 @@ namespace DevExpress.XtraGrid.Views.Base
         public ViewAppearances Appearance { get; } = new ViewAppearances();
         public event FocusedRowChangedEventHandler FocusedRowChanged;
         public event FocusedColumnChangedEventHandler FocusedColumnChanged;
+        /// <summary>Raised when a column's settings (caption, field, visibility, width ...) change.</summary>
+        public event EventHandler ColumnChanged;
+        internal void RaiseColumnChanged() => ColumnChanged?.Invoke(this, EventArgs.Empty);
         public event SelectionChangedEventHandler SelectionChanged;
         public event CellValueChangedEventHandler CellValueChanged;
         public event CellValueChangedEventHandler CellValueChanging;
@@ -136,7 +143,7 @@ namespace DevExpress.XtraGrid.Views.Base
         public event EventHandler HiddenEditor;
         public event CancelEventHandler ShowingEditor;
         public event FilterControlEventHandler FilterEditorCreated;
-        public event InitNewRowEventHandler InitNewRow;
+        public event Grid.InitNewRowEventHandler InitNewRow;
         public event CustomColumnDataEventHandler CustomUnboundColumnData;
         public event RowCellCustomDrawEventHandler CustomDrawCell;
 
@@ -434,7 +441,7 @@ namespace DevExpress.XtraGrid.Views.Base
             if (list is IBindingList bl && bl.AllowNew) bl.AddNew(); else return;
             RefreshData();
             FocusedRowHandle = rows.Count - 1;
-            InitNewRow?.Invoke(this, new InitNewRowEventArgs(focused));
+            InitNewRow?.Invoke(this, new Grid.InitNewRowEventArgs(focused));
         }
 
         // ---- focus and selection ----
@@ -463,6 +470,8 @@ namespace DevExpress.XtraGrid.Views.Base
         public int SelectedRowsCount => selected.Count;
         public int[] GetSelectedRows() => selected.OrderBy(h => h).ToArray();
         public bool IsRowSelected(int rowHandle) => selected.Contains(rowHandle);
+        /// <summary>Focuses the cell and selects its row.</summary>
+        public void SelectCell(int rowHandle, GridColumn column) { FocusedRowHandle = rowHandle; FocusedColumn = column; SelectRow(rowHandle); }
         public void SelectRow(int rowHandle)
         {
             if (!IsValidRowHandle(rowHandle) || selected.Contains(rowHandle)) return;
@@ -530,6 +539,8 @@ namespace DevExpress.XtraGrid.Views.Base
         }
         public bool UpdateCurrentRow() { PostEditor(); return true; }
         public bool IsEditing => GridControl != null && GridControl.Grid.IsCurrentCellInEditMode;
+        /// <summary>The editor open in the focused cell (the grid's editing control), Nothing when no cell is being edited.</summary>
+        public object ActiveEditor => IsEditing ? GridControl.Grid.EditingControl : null;
 
         // ---- showing it ----
         internal bool syncing;
@@ -710,6 +721,7 @@ namespace DevExpress.XtraGrid.Views.Base
         public DefaultBoolean AllowAddRows { get; set; }
         public DefaultBoolean AllowDeleteRows { get; set; }
         public DefaultBoolean AllowFixedGroups { get; set; }
+        public DefaultBoolean AlignGroupSummaryInGroupRow { get; set; }
         public DefaultBoolean AllowPartialGroups { get; set; }
         public bool AutoPopulateColumns { get; set; } = true;
         public bool AutoSelectAllInEditor { get; set; } = true;
@@ -719,7 +731,6 @@ namespace DevExpress.XtraGrid.Views.Base
         public bool AutoExpandAllGroups { get; set; }
         public bool AllowSortAnimation { get; set; }
     }
-    public enum EditorShowMode { Default = 0, MouseDown, MouseUp, Click, MouseDownFocused }
 
     public class ColumnViewOptionsSelection
     {
@@ -731,11 +742,13 @@ namespace DevExpress.XtraGrid.Views.Base
         public GridMultiSelectMode MultiSelectMode { get; set; }
         public bool InvertSelection { get; set; }
         public int CheckBoxSelectorColumnWidth { get; set; }
+        public DefaultBoolean ShowCheckBoxSelectorInColumnHeader { get; set; }
     }
 
     public class GridOptionsDetail
     {
         public bool EnableMasterViewMode { get; set; } = true;
+        public bool ShowDetailTabs { get; set; } = true;
     }
 
     public class ColumnViewOptionsFind
@@ -743,6 +756,8 @@ namespace DevExpress.XtraGrid.Views.Base
         public bool AlwaysVisible { get; set; }
         public bool AllowFindPanel { get; set; } = true;
         public bool ShowCloseButton { get; set; } = true;
+        public bool ShowFindButton { get; set; } = true;
+        public bool ShowClearButton { get; set; } = true;
         public FindMode FindMode { get; set; }
         public int FindDelay { get; set; } = 1000;
     }
@@ -841,12 +856,6 @@ namespace DevExpress.XtraGrid.Views.Base
     }
     public delegate void CustomColumnDataEventHandler(object sender, CustomColumnDataEventArgs e);
 
-    public class InitNewRowEventArgs : EventArgs
-    {
-        public InitNewRowEventArgs(int rowHandle) { RowHandle = rowHandle; }
-        public int RowHandle { get; }
-    }
-    public delegate void InitNewRowEventHandler(object sender, InitNewRowEventArgs e);
 
     public class FilterControlEventArgs : EventArgs
     {
@@ -893,7 +902,17 @@ namespace DevExpress.XtraGrid.Views.Grid
 {
     using DevExpress.XtraGrid.Views.Base;
 
+    public class InitNewRowEventArgs : EventArgs
+    {
+        public InitNewRowEventArgs(int rowHandle) { RowHandle = rowHandle; }
+        public int RowHandle { get; }
+    }
+    public delegate void InitNewRowEventHandler(object sender, InitNewRowEventArgs e);
+
     public enum DrawFocusRectStyle { None = 0, CellFocus, RowFocus, RowFullFocus }
+    public enum EditFormModifiedAction { Default = 0, Save, Cancel, Nothing }
+    /// <summary>Settings of the edit form; the grid edits its rows in place, so only the action on a modified row is kept.</summary>
+    public class GridOptionsEditForm { public EditFormModifiedAction ActionOnModifiedRowChange { get; set; } }
     public enum NewItemRowPosition { None = 0, Top, Bottom }
     public enum GridMultiSelectMode { RowSelect = 0, CellSelect, CheckBoxRowSelect }
     public enum GridMenuType { User = 0, Summary, Column, Group, Row }
@@ -926,6 +945,8 @@ namespace DevExpress.XtraGrid.Views.Grid
         public bool ShowIndicator { get; set; } = true;
         public ShowFilterPanelMode ShowFilterPanelMode { get; set; }
         public bool ShowGroupPanel { get; set; } = true;
+        public bool ShowGroupExpandCollapseButtons { get; set; } = true;
+        public bool ShowGroupedColumns { get; set; }
         public bool ShowDetailButtons { get; set; } = true;
         public bool ShowColumnHeaders { get; set; } = true;
         public bool ShowFooter { get; set; }
@@ -963,6 +984,7 @@ namespace DevExpress.XtraGrid.Views.Grid
     /// <summary>The table view of a grid.</summary>
     public partial class GridView : ColumnView
     {
+        public GridOptionsEditForm OptionsEditForm { get; } = new GridOptionsEditForm();
         GridControl hooked;
         int rowHeight = -1;
         public GridView() { }
@@ -979,6 +1001,8 @@ namespace DevExpress.XtraGrid.Views.Grid
         public GridColumn AutoFillColumn { get => autoFill; set { autoFill = value; LayoutChanged(); } }
         public DrawFocusRectStyle FocusRectStyle { get; set; }
         public int RowHeight { get => rowHeight; set { rowHeight = value; if (GridControl != null && value > 0) GridControl.Grid.RowTemplate.Height = value; } }
+        public int DetailHeight { get; set; } = 350;
+        public int FixedLineWidth { get; set; } = 2;
         public Form CustomizationForm { get; private set; }
         public int GroupCount => 0;
         public string PreviewFieldName { get; set; }
@@ -993,7 +1017,7 @@ namespace DevExpress.XtraGrid.Views.Grid
         public event CalcPreviewTextEventHandler CalcPreviewText;
         public event EventHandler EndGrouping;
         public event EventHandler ColumnPositionChanged;
-        public event EventHandler ColumnWidthChanged;
+        public event DevExpress.XtraGrid.Views.Base.ColumnEventHandler ColumnWidthChanged;
         public event PopupMenuShowingEventHandler PopupMenuShowing;
         public event CustomRowCellEditEventHandler CustomRowCellEdit;
         /// <summary>Raised for each row indicator cell (the row header) being painted.</summary>
@@ -1163,7 +1187,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             {
                 if (syncing || !(e.Column.Tag is GridColumn c)) return;
                 syncing = true; try { c.Width = e.Column.Width; } finally { syncing = false; }
-                ColumnWidthChanged?.Invoke(this, EventArgs.Empty);
+                ColumnWidthChanged?.Invoke(this, new DevExpress.XtraGrid.Views.Base.ColumnEventArgs(c));
             };
             g.ColumnDisplayIndexChanged += (s, e) =>
             {
@@ -1312,13 +1336,6 @@ namespace DevExpress.XtraGrid.Views.Grid
         public string PreviewText { get; set; }
     }
     public delegate void CalcPreviewTextEventHandler(object sender, CalcPreviewTextEventArgs e);
-
-    public class ColumnEventArgs : EventArgs
-    {
-        public ColumnEventArgs(GridColumn column) { Column = column; }
-        public GridColumn Column { get; }
-    }
-    public delegate void ColumnEventHandler(object sender, ColumnEventArgs e);
 
     public class ShowingPopupEditFormEventArgs : CancelEventArgs
     {

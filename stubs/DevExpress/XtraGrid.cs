@@ -54,8 +54,12 @@ namespace DevExpress.XtraGrid
             Grid.KeyDown += (s, e) => OnKeyDown(e);
             Grid.KeyUp += (s, e) => OnKeyUp(e);
             Grid.KeyPress += (s, e) => OnKeyPress(e);
+            Grid.EditingControlShowing += (s, e) => { e.Control.KeyDown -= RelayEditorKeyDown; e.Control.KeyDown += RelayEditorKeyDown; };
             Size = new Size(400, 200);
         }
+        /// <summary>Raised for a key pressed in the cell editor that is open.</summary>
+        public event KeyEventHandler EditorKeyDown;
+        void RelayEditorKeyDown(object sender, KeyEventArgs e) => EditorKeyDown?.Invoke(this, e);
         /// <summary>Raised once, when the control is first created on screen (or by ForceInitialize).</summary>
         public event EventHandler Load;
         public event EventHandler DataSourceChanged;
@@ -67,6 +71,9 @@ namespace DevExpress.XtraGrid
         public BaseView GetViewAt(Point pt) => ClientRectangle.Contains(pt) ? MainView : null;
         public GridLevelNode LevelTree { get; } = new GridLevelNode();
         public bool UseEmbeddedNavigator { get; set; }
+        Control embeddedNavigator;
+        /// <summary>The record navigator strip of the grid (its designer sets the margin).</summary>
+        public Control EmbeddedNavigator => embeddedNavigator ?? (embeddedNavigator = new Panel { Dock = DockStyle.Bottom, Height = 22 });
         public LookAndFeel.UserLookAndFeel LookAndFeel { get; } = new LookAndFeel.UserLookAndFeel(null);
         public bool ShowOnlyPredefinedDetails { get; set; }
         public BaseView MainView
@@ -126,9 +133,20 @@ namespace DevExpress.XtraGrid
 
     public class GridLevelNode
     {
-        public List<GridLevelNode> Nodes { get; } = new List<GridLevelNode>();
+        public GridLevelNodeCollection Nodes { get; } = new GridLevelNodeCollection();
         public string RelationName { get; set; }
         public BaseView LevelTemplate { get; set; }
+    }
+
+    public class GridLevelNodeCollection : List<GridLevelNode>
+    {
+        /// <summary>Shows the rows of the named relation with the given view as its template.</summary>
+        public GridLevelNode Add(string relationName, BaseView template)
+        {
+            var node = new GridLevelNode { RelationName = relationName, LevelTemplate = template };
+            Add(node);
+            return node;
+        }
     }
 
 }
@@ -169,7 +187,7 @@ namespace DevExpress.XtraGrid.Columns
         public GridColumn() { }
         internal ColumnView OwnerView { get; set; }
         public ColumnView View => OwnerView;
-        void Changed() => OwnerView?.LayoutChanged();
+        void Changed() { OwnerView?.LayoutChanged(); OwnerView?.RaiseColumnChanged(); }
         public string Name { get; set; } = "";
         public string FieldName { get => fieldName; set { fieldName = value ?? ""; Changed(); } }
         public string Caption { get => caption; set { caption = value ?? ""; Changed(); } }

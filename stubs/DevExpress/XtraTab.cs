@@ -33,6 +33,8 @@ namespace DevExpress.XtraTab
         bool pageVisible = true;
         public XtraTabPage() { }
         public XtraTabPage(string text) : base(text) { }
+        /// <summary>Whether the page can be closed from its header (True, or Default with Close in the control's HeaderButtons).</summary>
+        public DefaultBoolean ShowCloseButton { get; set; } = DefaultBoolean.Default;
         internal XtraTabControl Owner;
         public bool PageVisible { get => pageVisible; set { pageVisible = value; Owner?.SyncPages(); } }
         public bool PageEnabled { get; set; } = true;
@@ -62,9 +64,15 @@ namespace DevExpress.XtraTab
         IEnumerator IEnumerable.GetEnumerator() => list.GetEnumerator();
     }
 
+    [Flags] public enum TabButtons { None = 0, Default = 1, Prev = 2, Next = 4, Close = 8 }
+    public enum TabButtonShowMode { Default, Always, WhenNeeded, Never }
+
     /// <summary>Tabbed pages; SelectedPageChanging may refuse a switch, SelectedPageChanged reports it.</summary>
-    public class XtraTabControl : TabControl
+    public class XtraTabControl : TabControl, System.ComponentModel.ISupportInitialize
     {
+        /// <summary>The designer brackets the set-up: layout waits until EndInit.</summary>
+        public void BeginInit() => SuspendLayout();
+        public void EndInit() => ResumeLayout();
         bool syncing;
         XtraTabPage current;
         public XtraTabControl() { TabPages = new XtraTabPageCollection(this); }
@@ -72,6 +80,26 @@ namespace DevExpress.XtraTab
         public event TabPageChangedEventHandler SelectedPageChanged;
         public event TabPageChangingEventHandler SelectedPageChanging;
         public DefaultBoolean ShowTabHeader { get; set; }
+        public TabButtons HeaderButtons { get; set; } = TabButtons.Default;
+        public TabButtonShowMode HeaderButtonsShowMode { get; set; }
+        /// <summary>Raised, with the tab selected, by a middle click on a tab header or its right-click "Close", when HeaderButtons holds Close.</summary>
+        public event EventHandler CloseButtonClick;
+        protected override void OnMouseUp(MouseEventArgs e)
+        {
+            base.OnMouseUp(e);
+            if (e.Button != MouseButtons.Middle && e.Button != MouseButtons.Right) return;
+            for (int i = 0; i < base.TabPages.Count; i++)
+            {
+                if (!GetTabRect(i).Contains(e.Location)) continue;
+                var page = base.TabPages[i] as XtraTabPage;
+                var closable = page?.ShowCloseButton == DefaultBoolean.True || (page?.ShowCloseButton != DefaultBoolean.False && (HeaderButtons & TabButtons.Close) != 0);
+                if (!closable) return;
+                void Close() { SelectedTabPage = page; CloseButtonClick?.Invoke(this, EventArgs.Empty); }
+                if (e.Button == MouseButtons.Middle) Close();
+                else { var m = new ContextMenuStrip(); m.Items.Add("Close", null, (s, a) => Close()); m.Show(this, e.Location); }
+                return;
+            }
+        }
         public XtraTabPage SelectedTabPage
         {
             get => current;

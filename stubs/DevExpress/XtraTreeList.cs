@@ -26,6 +26,7 @@ namespace DevExpress.XtraTreeList
         public bool AllowBandResizing { get; set; } = true;
         public bool AllowColumnMoving { get; set; } = true;
         public bool AllowColumnResizing { get; set; } = true;
+        public bool AllowQuickHideColumns { get; set; } = true;
     }
     public class TreeListOptionsBehavior
     {
@@ -206,7 +207,7 @@ namespace DevExpress.XtraTreeList
         public event EventHandler Load;
         public event FocusedNodeChangedEventHandler FocusedNodeChanged;
         public event BeforeFocusNodeEventHandler BeforeFocusNode;
-        /// <summary>Raised when the tree starts to sort its nodes by a sorted column (the stand-in sorts by none).</summary>
+        /// <summary>Raised when the tree starts to sort its nodes by its sorted columns (EndSort).</summary>
         public event EventHandler StartSorting;
         public event CompareNodeValuesEventHandler CompareNodeValues;
         public event EventHandler SelectionChanged;
@@ -285,6 +286,52 @@ namespace DevExpress.XtraTreeList
             return new TreeListHitInfo { Node = tn?.Tag as TreeListNode, MousePoint = pt, HitInfoType = tn == null ? HitInfoType.Empty : HitInfoType.Cell, Column = Columns.Count > 0 ? Columns[0] : null };
         }
         public void ExpandAll() => View.ExpandAll();
+
+        object dataSource;
+        /// <summary>A DataTable (or DataView) names the columns (one per data column) and gives a root node per row.</summary>
+        public object DataSource
+        {
+            get => dataSource;
+            set
+            {
+                dataSource = value;
+                var table = value as System.Data.DataTable ?? (value as System.Data.DataView)?.Table;
+                Nodes.Clear();
+                if (table == null) return;
+                Columns.Clear();
+                foreach (System.Data.DataColumn dc in table.Columns) Columns.AddField(dc.ColumnName);
+                foreach (System.Data.DataRow r in table.Rows) Nodes.Add(r.ItemArray);
+            }
+        }
+
+        int sortLock;
+        /// <summary>Holds the sorting back until the matching EndSort.</summary>
+        public void BeginSort() => sortLock++;
+        /// <summary>Sorts every level's nodes by the sorted columns (SortOrder), raising StartSorting and, for each
+        /// pair compared, CompareNodeValues, whose handler may set Result.</summary>
+        public void EndSort()
+        {
+            if (sortLock > 0 && --sortLock > 0) return;
+            var sorted = Columns.Where(c => c.SortOrder != SortOrder.None).ToList();
+            if (sorted.Count == 0) return;
+            StartSorting?.Invoke(this, EventArgs.Empty);
+            int Compare(TreeListNode a, TreeListNode b)
+            {
+                foreach (var c in sorted)
+                {
+                    var va = a.GetValue(c); var vb = b.GetValue(c);
+                    int r = va == null || va is DBNull ? (vb == null || vb is DBNull ? 0 : -1) : vb == null || vb is DBNull ? 1
+                        : va is IComparable ca && va.GetType() == vb.GetType() ? ca.CompareTo(vb) : string.Compare(Convert.ToString(va), Convert.ToString(vb), StringComparison.CurrentCulture);
+                    if (c.SortOrder == SortOrder.Descending) r = -r;
+                    var e = new CompareNodeValuesEventArgs(a, b) { Result = r };
+                    CompareNodeValues?.Invoke(this, e);
+                    if (e.Result != 0) return e.Result;
+                }
+                return 0;
+            }
+            syncing = true;
+            try { Nodes.SortAll(Compare); View.SelectedNode = focused?.ViewNode; } finally { syncing = false; }
+        }
         public void CollapseAll() => View.CollapseAll();
         public void BeginUpdate() => View.BeginUpdate();
         public void EndUpdate() => View.EndUpdate();
@@ -313,6 +360,9 @@ namespace DevExpress.XtraTreeList.Columns
         public int AbsoluteIndex => Owner == null ? -1 : Owner.Columns.IndexOf(this);
         public object Tag { get; set; }
         public FormatInfo Format { get; } = new FormatInfo();
+        public DevExpress.XtraGrid.ColumnSortMode SortMode { get; set; }
+        /// <summary>The order the tree sorts its nodes in by this column (on EndSort).</summary>
+        public SortOrder SortOrder { get; set; } = SortOrder.None;
     }
 
     public class TreeListColumnCollection : IEnumerable<TreeListColumn>, IEnumerable
@@ -454,6 +504,19 @@ namespace DevExpress.XtraTreeList.Nodes
             if (t != null) { if (t.Selection.Contains(node)) t.Selection.Remove(node); if (t.FocusedNode == node) t.FocusedNode = null; }
         }
         public void Clear() { foreach (var n in list.ToArray()) Remove(n); }
+        /// <summary>Orders these nodes and, below them, each level (stable), and the shown nodes with them.</summary>
+        internal void SortAll(Comparison<TreeListNode> compare)
+        {
+            var ordered = list.Select((n, i) => (n, i)).OrderBy(x => x.n, Comparer<TreeListNode>.Create(compare)).ThenBy(x => x.i).Select(x => x.n).ToList();
+            list.Clear(); list.AddRange(ordered);
+            var vn = ViewNodes;
+            if (vn != null && list.All(n => n.ViewNode != null))
+            {
+                foreach (var n in list) n.ViewNode.Remove();
+                foreach (var n in list) { vn.Add(n.ViewNode); if (n.expanded) n.ViewNode.Expand(); }
+            }
+            foreach (var n in list) n.Nodes.SortAll(compare);
+        }
         public IEnumerator<TreeListNode> GetEnumerator() => list.GetEnumerator();
         IEnumerator IEnumerable.GetEnumerator() => list.GetEnumerator();
     }

@@ -32,8 +32,10 @@ namespace EO.Pdf
 
     public class PdfPage
     {
-        internal readonly P.PdfPage Page;
-        internal PdfPage(P.PdfPage page) { Page = page; }
+        private readonly PdfDocument owner;
+        internal readonly int Index;
+        internal PdfPage(PdfDocument owner, int index) { this.owner = owner; Index = index; }
+        internal P.PdfPage Page => owner.Doc.Pages[Index];
         public PdfContentCollection Contents => new PdfContentCollection(this);
     }
 
@@ -50,13 +52,13 @@ namespace EO.Pdf
         private readonly PdfDocument doc;
         internal PdfPageCollection(PdfDocument doc) { this.doc = doc; }
         public int Count => doc.Doc.PageCount;
-        public PdfPage this[int index] => new PdfPage(doc.Doc.Pages[index]);
+        public PdfPage this[int index] => index >= 0 && index < Count ? new PdfPage(doc, index) : throw new ArgumentOutOfRangeException(nameof(index));
         /// <summary>Adds a letter-size page.</summary>
         public PdfPage Add()
         {
             var p = doc.Doc.AddPage();
             p.Width = PD.XUnit.FromInch(8.5); p.Height = PD.XUnit.FromInch(11);
-            return new PdfPage(p);
+            return new PdfPage(doc, Count - 1);
         }
     }
 
@@ -76,6 +78,10 @@ namespace EO.Pdf
 
     public class PdfBookmarkCollection : List<PdfBookmark> { }
 
+    /// <summary>
+    /// A PDF document. It stays open for changes after it is saved or merged: the stand-in writes
+    /// it out and reads it back each time.
+    /// </summary>
     public class PdfDocument
     {
         internal P.PdfDocument Doc;
@@ -85,8 +91,8 @@ namespace EO.Pdf
 
         public PdfDocument() { Doc = new P.PdfDocument(); }
         /// <summary>Opens a PDF file.</summary>
-        public PdfDocument(string fileName) { Doc = PI.PdfReader.Open(fileName, PI.PdfDocumentOpenMode.Import); }
-        public PdfDocument(Stream stream) { Doc = PI.PdfReader.Open(stream, PI.PdfDocumentOpenMode.Import); }
+        public PdfDocument(string fileName) { Doc = PI.PdfReader.Open(fileName, PI.PdfDocumentOpenMode.Modify); }
+        public PdfDocument(Stream stream) { Doc = PI.PdfReader.Open(stream, PI.PdfDocumentOpenMode.Modify); }
 
         /// <summary>A new document holding the pages of each document in order.</summary>
         public static PdfDocument Merge(params PdfDocument[] docs)
@@ -94,51 +100,33 @@ namespace EO.Pdf
             var merged = new PdfDocument();
             foreach (var d in docs)
             {
-                if (d == null) continue;
-                var src = d.Readable();
+                if (d == null || d.Doc.PageCount == 0) continue;
+                var src = PI.PdfReader.Open(new MemoryStream(d.Bytes()), PI.PdfDocumentOpenMode.Import);
                 foreach (var page in src.Pages) merged.Doc.AddPage(page);
             }
             return merged;
         }
 
-        // A document made here can't lend its pages to another until it is read back.
-        private P.PdfDocument Readable()
+        // The document as written now; it is read back so it can still be changed.
+        private byte[] Bytes()
         {
-            if (Doc.PageCount == 0 || IsImported) return Doc;
+            if (Doc.PageCount == 0) Doc.AddPage();
             var ms = new MemoryStream();
-            WriteTo(ms);
-            ms.Position = 0;
-            return PI.PdfReader.Open(ms, PI.PdfDocumentOpenMode.Import);
+            Doc.Save(ms, false);
+            var bytes = ms.ToArray();
+            Doc = PI.PdfReader.Open(new MemoryStream(bytes), PI.PdfDocumentOpenMode.Modify);
+            return bytes;
         }
-        private bool IsImported => Doc.IsImported;
 
         private void WriteTo(Stream s)
         {
-            var doc = IsImported ? Copy() : Doc;
-            if (doc.PageCount == 0) doc.AddPage();
+            var bytes = Bytes();
+            if (Bookmarks.Count == 0 && PageMode != PdfPageMode.UseOutlines) { s.Write(bytes, 0, bytes.Length); return; }
+            var doc = PI.PdfReader.Open(new MemoryStream(bytes), PI.PdfDocumentOpenMode.Modify);
             foreach (var b in Bookmarks)
-            {
-                if (b.Destination == null) continue;
-                int i = Doc.Pages.Cast<P.PdfPage>().ToList().IndexOf(b.Destination.Page.Page);
-                doc.Outlines.Add(b.Text, doc.Pages[Math.Max(0, i)]);
-            }
+                if (b.Destination != null) doc.Outlines.Add(b.Text, doc.Pages[Math.Min(b.Destination.Page.Index, doc.PageCount - 1)]);
             if (PageMode == PdfPageMode.UseOutlines) doc.PageMode = P.PdfPageMode.UseOutlines;
             doc.Save(s, false);
-        }
-
-        private P.PdfDocument Copy()
-        {
-            var d = new P.PdfDocument();
-            foreach (var page in Doc.Pages) d.AddPage(page);
-            // keep the bookmarks pointing at the copied pages
-            for (int i = 0; i < Bookmarks.Count; i++)
-                if (Bookmarks[i].Destination != null)
-                {
-                    int idx = Doc.Pages.Cast<P.PdfPage>().ToList().IndexOf(Bookmarks[i].Destination.Page.Page);
-                    Bookmarks[i].Destination = new PdfDestination(new PdfPage(d.Pages[Math.Max(0, idx)]), Bookmarks[i].Destination.FitMode);
-                }
-            Doc = d;
-            return d;
         }
 
         public void Save(string fileName) { using (var fs = File.Create(fileName)) WriteTo(fs); }

@@ -54,6 +54,14 @@ namespace Integrations.Banking
                 using (var image = new Bitmap(stream)) return new Bitmap(image);
             }
         }
+
+        /// <summary>Decodes an image from its bytes.</summary>
+        public static Bitmap ConvertToBitmap(byte[] bytes)
+        {
+            if (bytes == null || bytes.Length == 0) throw new ArgumentNullException(nameof(bytes));
+            using (var stream = new MemoryStream(bytes))
+            using (var image = new Bitmap(stream)) return new Bitmap(image);
+        }
     }
 
     /// <summary>One day's lockbox records from one bank.</summary>

@@ -3,6 +3,12 @@
 // Only the members the project's files call.
 namespace Integrations
 {
+    /// <summary>Integration partners by their IntegrationPartnerID (the ids AlmeVo.Enums.IntegrationPartners gives them).</summary>
+    public enum IntegrationPartners
+    {
+        JPMorgan = 6
+    }
+
     /// <summary>An outside partner the program talks to: its address and credentials.</summary>
     public class IntegrationPartner
     {

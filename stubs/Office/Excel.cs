@@ -5,11 +5,17 @@
 using System;
 using System.Collections.Generic;
 using System.IO;
+using System.Linq;
 
 namespace Microsoft.Office.Interop.Excel
 {
     public enum XlWindowState { xlMaximized = -4137, xlMinimized = -4140, xlNormal = -4143 }
     public enum XlHAlign { xlHAlignGeneral = 1, xlHAlignCenter = -4108, xlHAlignLeft = -4131, xlHAlignRight = -4152 }
+    public enum XlPageOrientation { xlPortrait = 1, xlLandscape = 2 }
+    public enum XlBordersIndex { xlDiagonalDown = 5, xlDiagonalUp = 6, xlEdgeLeft = 7, xlEdgeTop = 8, xlEdgeBottom = 9, xlEdgeRight = 10, xlInsideVertical = 11, xlInsideHorizontal = 12 }
+    public enum XlColorIndex { xlColorIndexAutomatic = -4105, xlColorIndexNone = -4142 }
+    public enum XlBorderWeight { xlHairline = 1, xlThin = 2, xlMedium = -4138, xlThick = 4 }
+    public enum XlLineStyle { xlLineStyleNone = -4142, xlContinuous = 1, xlDash = -4115, xlDot = -4118, xlDouble = -4119 }
 
     public enum XlFileFormat
     {
@@ -104,8 +110,25 @@ namespace Microsoft.Office.Interop.Excel
         {
             int r = Convert.ToInt32(RowIndex), c = Convert.ToInt32(ColumnIndex);
             if (!cells.TryGetValue(r, out var row)) cells[r] = row = new SortedDictionary<int, Range>();
-            if (!row.TryGetValue(c, out var cell)) row[c] = cell = new Range();
+            if (!row.TryGetValue(c, out var cell)) row[c] = cell = new Range { Row = r, Column = c };
             return cell;
+        }
+
+        /// <summary>The print settings of the sheet.</summary>
+        public PageSetup PageSetup { get; } = new PageSetup();
+
+        /// <summary>The block of cells from Cell1 to Cell2 (two cells of this sheet); its formatting goes to each of them.</summary>
+        public Range Range(object Cell1, object Cell2)
+        {
+            Range a = (Range)Cell1, b = (Range)Cell2;
+            var block = new Range();
+            for (int r = Math.Min(a.Row, b.Row); r <= Math.Max(a.Row, b.Row); r++)
+                for (int c = Math.Min(a.Column, b.Column); c <= Math.Max(a.Column, b.Column); c++)
+                    block.Parts.Add(Cells(r, c));
+            block.Font.Targets.AddRange(block.Parts.ConvertAll(p => p.Font));
+            block.Interior.Targets.AddRange(block.Parts.ConvertAll(p => p.Interior));
+            block.Borders.Targets.AddRange(block.Parts.ConvertAll(p => p.Borders));
+            return block;
         }
 
         /// <summary>The one-based column, for its width and alignment.</summary>
@@ -130,7 +153,9 @@ namespace Microsoft.Office.Interop.Excel
                     // A leading apostrophe marks literal text, as in Excel; it is not part of the value.
                     var v = Convert.ToString(cell.Value.FormulaR1C1 ?? cell.Value.Value) ?? "";
                     if (v.StartsWith("'")) v = v.Substring(1);
-                    sb.Append("<Cell ss:Index=\"").Append(cell.Key).Append("\"><Data ss:Type=\"String\">").Append(esc(v)).Append("</Data></Cell>");
+                    sb.Append("<Cell ss:Index=\"").Append(cell.Key).Append("\"");
+                    if (cell.Value.MergeAcross > 0) sb.Append(" ss:MergeAcross=\"").Append(cell.Value.MergeAcross).Append("\"");
+                    sb.Append("><Data ss:Type=\"String\">").Append(esc(v)).Append("</Data></Cell>");
                 }
                 sb.Append("</Row>\n");
             }
@@ -151,7 +176,72 @@ namespace Microsoft.Office.Interop.Excel
         public object ColumnWidth { get; set; }
         public object HorizontalAlignment { get; set; }
         public Range EntireColumn => this;
+        internal int Row, Column;
+        /// <summary>The cells of a block made by Worksheet.Range (empty for a single cell).</summary>
+        internal readonly List<Range> Parts = new List<Range>();
+        /// <summary>How many cells to the right this cell spans after Merge.</summary>
+        internal int MergeAcross;
+        public Font Font { get; } = new Font();
+        public Interior Interior { get; } = new Interior();
+        public Borders Borders { get; } = new Borders();
+        /// <summary>Joins the cells of each row of the block into its first cell.</summary>
+        public void Merge()
+        {
+            foreach (var row in Parts.GroupBy(p => p.Row))
+            {
+                var first = row.OrderBy(p => p.Column).First();
+                first.MergeAcross = row.Count() - 1;
+            }
+        }
         /// <summary>Column widths are not kept by this stand-in, so there is nothing to fit.</summary>
         public object AutoFit() => true;
+    }
+
+    /// <summary>Character formatting of a cell or block; set on a block it goes to each cell.</summary>
+    public class Font
+    {
+        internal readonly List<Font> Targets = new List<Font>();
+        object color, size, underline, bold;
+        public object Color { get => color; set { color = value; foreach (var t in Targets) t.Color = value; } }
+        public object Size { get => size; set { size = value; foreach (var t in Targets) t.Size = value; } }
+        public object Underline { get => underline; set { underline = value; foreach (var t in Targets) t.Underline = value; } }
+        public object Bold { get => bold; set { bold = value; foreach (var t in Targets) t.Bold = value; } }
+    }
+
+    public class Interior
+    {
+        internal readonly List<Interior> Targets = new List<Interior>();
+        object color;
+        public object Color { get => color; set { color = value; foreach (var t in Targets) t.Color = value; } }
+    }
+
+    public class Borders
+    {
+        internal readonly List<Borders> Targets = new List<Borders>();
+        object lineStyle, colorIndex, weight;
+        public object LineStyle { get => lineStyle; set { lineStyle = value; foreach (var t in Targets) t.LineStyle = value; } }
+        public object ColorIndex { get => colorIndex; set { colorIndex = value; foreach (var t in Targets) t.ColorIndex = value; } }
+        public object Weight { get => weight; set { weight = value; foreach (var t in Targets) t.Weight = value; } }
+        readonly Dictionary<XlBordersIndex, Borders> edges = new Dictionary<XlBordersIndex, Borders>();
+        /// <summary>One edge's border; set on a block it goes to that edge of each cell.</summary>
+        public Borders this[XlBordersIndex index]
+        {
+            get
+            {
+                if (!edges.TryGetValue(index, out var edge))
+                {
+                    edge = new Borders();
+                    foreach (var t in Targets) edge.Targets.Add(t[index]);
+                    edges[index] = edge;
+                }
+                return edge;
+            }
+        }
+    }
+
+    public class PageSetup
+    {
+        public string PrintTitleRows { get; set; } = "";
+        public XlPageOrientation Orientation { get; set; } = XlPageOrientation.xlPortrait;
     }
 }

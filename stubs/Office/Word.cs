@@ -50,7 +50,7 @@ namespace Microsoft.Office.Interop.Word
         internal Documents(Application app) { App = app; }
         internal Document Last => open.Count == 0 ? null : open[open.Count - 1];
         /// <summary>Opens the file (quotes around the name are dropped).</summary>
-        public Document Open(object FileName, object ConfirmConversions = null)
+        public Document Open(object FileName, object ConfirmConversions = null, object ReadOnly = null)
         {
             var path = ((string)FileName).Trim('"');
             var doc = new Document(this, File.ReadAllBytes(path)) { FullName = path };
@@ -98,7 +98,7 @@ namespace Microsoft.Office.Interop.Word
         {
             throw new NotSupportedException("Exporting a document as " + ExportFormat + " needs Microsoft Word.");
         }
-        public void Close(object SaveChanges = null) { owner.Remove(this); }
+        public void Close(object SaveChanges = null, object OriginalFormat = null, object RouteDocument = null) { owner.Remove(this); }
     }
 
     public class Bookmarks : IEnumerable<Bookmark>

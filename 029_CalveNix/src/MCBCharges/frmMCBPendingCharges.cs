@@ -42,7 +42,7 @@ namespace CalveNix.MCBCharges
         public frmMCBPendingCharges(CaliberData.Data dt, Usr usr, DataCore.Clients clients)
         {
             InitializeComponent();
-            Icon = Globals.Favicon;
+            Icon = SharedObjects.Globals.Favicon;
             // This is a separate data object with the same connection settings and user. The
             // passed dt is kept for building MCBCharge and the edit form.
             mlocaldt = new CaliberData.Data(dt.ConnectionString, dt.URL, dt.ConnectionType, usr);

@@ -177,6 +177,10 @@ namespace APStatic.Enums
             WorkFlow_Approve,
             WorkFlow_Comment,
             WorkFlow_ReadyToPay,
+            // approvals by stage, as the billing files (029) name them
+            APApproved,
+            ManagerApproved,
+            BoardApproved,
 
             // other names of the actions above
             Received = RECEIVED_TO_ROUTE,
@@ -245,7 +249,12 @@ namespace APStatic.Enums
             Board = BoardApproveable,
             BoardApproval = BoardApproveable,
             ReadyForAPToPay = ReadyToPay,
-            Rejection = Rejected
+            Rejection = Rejected,
+
+            // names the billing files (029) use for the approval stages
+            ApApproved = APApproveable,
+            ManagerApproved = MgrApproveable,
+            BoardApproved = BoardApproveable
         }
 
         /// <summary>How a stage stands in a process.</summary>

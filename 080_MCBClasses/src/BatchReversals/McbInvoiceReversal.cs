@@ -1,8 +1,8 @@
 using APClasses;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using System.Collections.Generic;
 using System.Data;
-using static SharedObjects.DataRowExtensions;
+using static MCBClasses.DataRowExtensions;
 
 namespace MCBClasses.BatchReversals
 {

@@ -1,6 +1,6 @@
 using CaliberData;
 using AlmeVo;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using SharedObjects;
 using System;
 using System.Collections;

@@ -2,7 +2,7 @@ using System.Collections;
 using System.Data;
 using System.Data.OleDb;
 using CaliberData;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using AlmeVo;
 using SharedObjects;
 

@@ -1,5 +1,5 @@
 using Common_Objects;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using System;
 using System.Collections.Generic;
 

@@ -6,7 +6,7 @@ using APClasses;
 using CaliberData;
 using Common_Objects;
 using AlmeVo;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 
 namespace MCBClasses.MCBTransactions
 {

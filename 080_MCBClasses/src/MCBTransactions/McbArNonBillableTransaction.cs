@@ -2,7 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Data;
 using Common_Objects;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 
 namespace MCBClasses.MCBTransactions
 {
@@ -27,7 +27,7 @@ namespace MCBClasses.MCBTransactions
         public string VoidMessage => "۰۰۰ REVERSED ۰۰۰";
         public string DescriptionDetails => RefNumber;
 
-        public McbArNonBillableTransaction(DataRow row) : base(row)
+        public McbArNonBillableTransaction(DataRow row) : base(row, 0)
         {
             DateCreated = Convert.ToDateTime(base.DateCreated);
             OpenAmount = base.OpenAmount;

@@ -6,11 +6,11 @@ using System.Linq;
 using APClasses;
 using CaliberData;
 using Common_Objects;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using MCBClasses.BatchReversals;
 using SharedObjects;
-using SharedObjects.Globals;
-using static SharedObjects.DataRowExtensions;
+using static SharedObjects.Globals;
+using static MCBClasses.DataRowExtensions;
 using static SharedObjects.Functions;
 namespace MCBClasses.Reversals
 {

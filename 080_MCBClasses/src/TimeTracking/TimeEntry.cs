@@ -4,7 +4,7 @@ using System.Data;
 using System.Data.OleDb;
 using System.Text;
 using CaliberData;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using AlmeVo;
 using SharedObjects;
 

@@ -11,6 +11,8 @@ namespace EmailLibrary.Classes
         public FieldCodeHelper()
         {
         }
+        /// <summary>A field code with no value yet.</summary>
+        public FieldCodeHelper(string fieldCode) : this(fieldCode, "") { }
         public FieldCodeHelper(string fieldCode, string value)
         {
             this.FieldCode = fieldCode;

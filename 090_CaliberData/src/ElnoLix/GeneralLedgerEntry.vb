@@ -18,8 +18,13 @@ Public Class GeneralLedgerEntry
         BankRec
         OtherDep
         DepositEntry
+        Voids ' the reversing entries of a voided payment (053)
+        Expenses ' the expense credits central disbursing (022) posts when it reverses a disbursement
         ' The name the AP classes (035) post invoices under.
         APInvoice = AP
+        ' Names the invoice entry part (024) uses: the payables source, and the payments posted against it.
+        Accounts_Payable = AP
+        ACPayments = Expenses + 1
     End Enum
 
     Private mGLID As Integer

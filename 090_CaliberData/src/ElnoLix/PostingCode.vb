@@ -31,6 +31,16 @@ Namespace CaliberData
         End Set
     End Property
 
+    ''' <summary>The code text (bg) under the name the delinquency part (002) and the program read it by.</summary>
+    Public Property PostingCode() As String
+        Get
+            Return mPostingCode
+        End Get
+        Set(ByVal Value As String)
+            mPostingCode = Value
+        End Set
+    End Property
+
     Private mLineItemDescription As String = String.Empty
     Public Property LineItemDescription() As String
         Get

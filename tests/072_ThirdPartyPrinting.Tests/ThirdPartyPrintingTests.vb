@@ -1,0 +1,56 @@
+Imports System.IO
+Imports ThirdPartyPrinting
+Imports Xunit
+Imports J = ThirdPartyPrinting.Assignment.PrintJobTypes
+
+Public Class ThirdPartyPrintingTests
+    ' Which providers each kind of print job may be sent to (the settings form lists only these).
+    <Theory>
+    <InlineData("LetterStream", J.Delinquency, False)>
+    <InlineData("LetterStream", J.Statements, True)>
+    <InlineData("OptimalOutsource", J.Delinquency, False)>
+    <InlineData("OptimalOutsource", J.Coupons, True)>
+    <InlineData("PagePerPage", J.Delinquency, False)>
+    <InlineData("PagePerPage", J.Maintenance, True)>
+    <InlineData("BankACount", J.Coupons, True)>
+    <InlineData("BankACount", J.Compliance, False)>
+    <InlineData("HoaMailers", J.Delinquency, True)>
+    Public Sub ProviderAllowedByJobType(provider As String, job As J, allowed As Boolean)
+        ' Made without its constructor, which loads the account from the database.
+        Dim p As Provider = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(Provider).Assembly.GetType("ThirdPartyPrinting." & provider)), Provider)
+        Assert.Equal(allowed, p.IsThisProviderAllowedByJobType(job))
+    End Sub
+
+    ' A provider option lists its trimmed choices, and a blank stored value reads as the default.
+    <Theory>
+    <InlineData("", "White")>
+    <InlineData("Blue", "Blue")>
+    Public Sub ProviderOptionFromRow(stored As String, expected As String)
+        Dim t As New DataTable
+        For Each c In {"OptionID", "Name", "PossibleValues", "DefaultValue", "Value"}
+            t.Columns.Add(c)
+        Next
+        Dim o As New ProviderOption(t.Rows.Add(1, "paper color", "White, Blue ,Pink", "White", stored))
+        Assert.Equal({"White", "Blue", "Pink"}, o.PossibleValues)
+        Assert.Equal(expected, o.Value)
+    End Sub
+
+    ' A client's files go out as one merged PDF, back to back in order, one mailing per file.
+    <Fact>
+    Public Sub ClientFilesMergeInOrder()
+        Dim dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString)).FullName
+        Dim cfc As New ClientFileCollection(5)
+        For Each pages In {2, 1}
+            Dim doc As New EO.Pdf.PdfDocument
+            For i = 1 To pages
+                doc.Pages.Add()
+            Next
+            Dim f As String = Path.Combine(dir, pages & ".pdf")
+            doc.Save(f)
+            cfc.Files.Add(New ClientFile(5, f, Nothing, "A1", Nothing))
+        Next
+        cfc.StampAndMergeFiles()
+        Assert.Equal(2, cfc.Mailings)
+        Assert.Equal(3, New EO.Pdf.PdfDocument(cfc.MergedPDFPath).Pages.Count)
+    End Sub
+End Class
