@@ -201,6 +201,8 @@ Public Class Units
             UnitNum = UnitNumber
             sun_UnitNumber = UnitNumber
             ByUnit = UnitNumber
+            ID = LotNumber
+            ByGrouping = LotNumber
         End Enum
 
         Public Enum SortDirections

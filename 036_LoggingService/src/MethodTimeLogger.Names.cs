@@ -6,6 +6,10 @@ namespace LoggingService
     {
         /// <summary>Opens the method's frame for a Using block, as Log(method, area) does.</summary>
         public static MethodTimeLogger Track(MethodBase method, string functionalArea) => new MethodTimeLogger(method, functionalArea);
+
+        /// <summary>Opens the calling method's frame under the functional area, for a Using block.</summary>
+        [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoInlining)]
+        public static MethodTimeLogger StartTimer(string functionalArea) => new MethodTimeLogger(new System.Diagnostics.StackFrame(1).GetMethod(), functionalArea);
     }
 
     /// <summary>The report generator's (061) name for a MethodTimeLogger held in a Using block.</summary>

@@ -90,6 +90,15 @@ namespace LoggingService
             _watch = Stopwatch.StartNew();
         }
 
+        /// <summary>The same for a method in hand, timed under the session (area) name.</summary>
+        public TimeLogger(MethodBase method, string sessionID)
+        {
+            _method = method;
+            _area = sessionID ?? "";
+            if (_method != null) MethodTimeLogger.Enter(_method, _area);
+            _watch = Stopwatch.StartNew();
+        }
+
         public void Dispose()
         {
             if (_disposed) return;

@@ -88,16 +88,17 @@ namespace LoggingService
         }
 
         // Overload without parameter capture.
-        public static void Enter(MethodBase method, string functionalArea)
+        public static MethodTimeLogger Enter(MethodBase method, string functionalArea)
         {
-            Enter(method, functionalArea, kpi: false);
+            return Enter(method, functionalArea, kpi: false);
         }
 
-        public static void Enter(MethodBase method, string functionalArea, bool kpi)
+        /// <summary>Opens the method's frame; the returned handle logs the elapsed time when disposed (a Using block).</summary>
+        public static MethodTimeLogger Enter(MethodBase method, string functionalArea, bool kpi)
         {
             if (!QosConfig.Enabled)
             {
-                return;
+                return new MethodTimeLogger(method, functionalArea, Stopwatch.StartNew());
             }
 
             // Taken before the try so the finally measures everything, including EnsureHeartbeat's
@@ -164,6 +165,7 @@ namespace LoggingService
                     operation.Counters.OverheadTicks += enterTicks;
                 }
             }
+            return new MethodTimeLogger(method, functionalArea, Stopwatch.StartNew());
         }
 
         public static void Fault(MethodBase method, Exception exception)

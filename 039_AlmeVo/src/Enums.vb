@@ -55,9 +55,23 @@ Public Class Enums
         NonACHOnly = 2
     End Enum
 
+    ''' <summary>How xNullFunctions returns a missing value: RETURNDEFAULT gives the type's default (dir 0), RETURNSQL the SQL literal form (dir 1).</summary>
+    Public Enum xNULLRETURNTYPE
+        RETURNDEFAULT = 0
+        RETURNSQL = 1
+    End Enum
+
+    ''' <summary>What a bank lockbox line carries (LockboxRecords.BankDataType): a check, or a coupon/payment line.</summary>
+    Public Enum BankDataTypes
+        Check = 0
+        Coupon = 1
+    End Enum
+
     Public Enum ACHRecordGroup
         PPD = 0
         WEB = 1
+        ' Names the BelteLin (070) files use.
+        Undefined = 2
     End Enum
 
     Public Enum APAgingDateType
@@ -533,6 +547,30 @@ Public Class Enums
         PostBillInGL = InvoiceAPPosted
         ' Names the invoice entry part (024) uses: those that name a member above are joined to it.
         ProcessGLEntriesPosted = GLEntryPosted
+        ' Names the BelteLin (070) files use.
+        ARLockboxProcessingCompleted = 368
+        ARLockboxProcessingFailed = 369
+        ARLockboxProcessingNoRecords = 370
+        BatchHasNoLockboxRecords = 371
+        BatchLockboxFailed = 372
+        BatchLockboxSuccess = 373
+        CaliberPaymentGatewayClientAddFailure = 374
+        CaliberPaymentGatewayClientAdded = 375
+        ChargebackProcessingFailure = 376
+        ChargebackReceived = 377
+        General = 378
+        Generic = 379
+        InvalidBankAccountNumberAlert = 380
+        LockboxCheckAmountFromELMENIALockboxIsInvalid = 381
+        LockboxCheckAmountFromELMENIALockboxIsZero = 382
+        LockboxDataFailed = 383
+        LockboxFailure = 384
+        LockboxProcessed = 385
+        LockboxSuccess = 386
+        NSFCheck = 387
+        NoAccountMatchOnLockboxRefNumber = 388
+        PaymentReturned = 389
+        TaskNotProcessed = 390
     End Enum
 
     Public Enum AlertGatewayTypes
@@ -601,12 +639,22 @@ Public Class Enums
         Account = 13
         stAccount = Account
         MemberPayment = 14
+        ' Names the BelteLin (070) files use.
+        Alliance_ACH_API = 15
+        AutomatedBankingApiTransactions = 16
+        AutomationService = 17
+        BatchProcessing = 18
+        CheckImage = 19
+        PostChargebacks = 20
+        ReportID = 21
     End Enum
 
     Public Enum AppliedPaymentSorting
         PostingCodeThenDate = 0
         DateThenPostingCode = 1
         yOldestToNewest = DateThenPostingCode
+        ' Names the BelteLin (070) files use.
+        PrecedencePlusDate = 2
     End Enum
 
     Public Enum ArcStepActions
@@ -742,6 +790,8 @@ Public Class Enums
         ' Names the Common_Objects files use that no member above stands for.
         Columbia_Core_Solutions = 11
         Not_Set = 12
+        ' Names the BelteLin (070) files use.
+        Merchant = 13
     End Enum
 
     ''' <summary>
@@ -834,6 +884,8 @@ Public Class Enums
     ''' <summary>The kinds of posting batch GetNextBatchID opens (015 voids and reissues payments under InvoicePayments).</summary>
     Public Enum BatchTypes
         InvoicePayments = 0
+        ' Names the BelteLin (070) files use.
+        SystemAutoFine = 1
     End Enum
 
     Public Enum ClosingTypes
@@ -858,6 +910,8 @@ Public Class Enums
         AccountsReceivableClosingDate = AR
         AccountsPayableClosingDate = AP
         GeneralLedgerClosingDate = GL
+        ' Names the BelteLin (070) files use.
+        Standard = 4
     End Enum
 
     ''' <summary>
@@ -919,6 +973,8 @@ Public Class Enums
         RemoteFallback = BinaryFirstThenWebService
         Cloud = None
         iSQLServer = DirectOnly
+        ' Names the BelteLin (070) files use.
+        SQLAuthentication = 6
     End Enum
 
     ''' <summary>
@@ -953,6 +1009,13 @@ Public Class Enums
         NONE = 3
         ' The printing files (074) name the large coupon so.
         BIG = Large
+        ' Names the BelteLin (070) files use.
+        Jumbo = 4
+        Landscape = 5
+        Normal = 6
+        xFourAcross = 7
+        xThreeAcross = 8
+        xTwoAcross = 9
     End Enum
 
 
@@ -999,6 +1062,33 @@ Public Class Enums
         RedeemRad
         RedeemSnap
         SocialLike
+        ' Names the BelteLin (070) files use.
+        ACHCoupon = 31
+        ACHReturnCoupon = 32
+        BBT_Style = 33
+        BankACountBAM080051 = 34
+        BankACountBAM08008_009 = 35
+        BaseBridge = 36
+        CNT = 37
+        CentennialBankStyle = 38
+        Client = 39
+        ClientCoupon = 40
+        CsvCityNationalBank = 41
+        HOAMailers = 42
+        HoaMailersStyle = 43
+        LetterStreamStyle = 44
+        OptimalCoupons = 45
+        OptimalOutsourcingStyle = 46
+        OptimalOutsourcingStyleAdvanced = 47
+        PagePerPageStyle = 48
+        Print = 49
+        SER = 50
+        SouthDataStatement = 51
+        SouthDataStatementCoupon = 52
+        SouthDataStyleCSV = 53
+        SouthDataStylePAN = 54
+        SouthDataStylePanAlt = 55
+        SouthDataStyleQrCode = 56
     End Enum
 
     ''' <summary>
@@ -1579,6 +1669,19 @@ Public Class Enums
         DataVault
         BankFile
         ELMENIAConnectLive
+        ' Names the BelteLin (070) files use.
+        Bankmobile = 3
+        Board = 4
+        CaliberServiceAPI = 5
+        ConnectLive = 6
+        EFDirect = 7
+        ELMENIA = 8
+        JHA = 9
+        ManualEntry = 10
+        MiscEDI = 11
+        RealPage = 12
+        UnionBank = 13
+        credjoy = 14
     End Enum
 
     ''' <summary>
@@ -2032,6 +2135,8 @@ Public Class Enums
         otOtherPayee = OtherPayee
         CorpDocuments = 403
         Investor = 404
+        ' Names the BelteLin (070) files use.
+        Chargeback = 405
     End Enum
 
 
@@ -2212,6 +2317,11 @@ Public Class Enums
         Escrow = -48
         Generic = -49
         ManualWithOnlineInvoice = -50
+        ' Names the BelteLin (070) files use.
+        AutoCheck = 9
+        ElectronicReferenceCheck = 10
+        Payment = 11
+        RentsOwnerPortion = 12
     End Enum
 
     Public Enum PaymentValidationCodes
@@ -2276,6 +2386,12 @@ Public Class Enums
         CommunityAssociationBank = 15
         FirstCitizens = 16
         SmartStreet = 17
+        ' Names the BelteLin (070) files use.
+        ACB = 18
+        ACHCommaDelimited = 19
+        CABFixedLen = 20
+        FAB = 21
+        NoSetup = 22
     End Enum
 
     Public Enum PostingCodeTypes
@@ -2358,6 +2474,10 @@ Public Class Enums
         ' 072 names these two so.
         OptimalOutsource = OptimalOutsourcing
         PPP = PagePerPage
+        ' Names the BelteLin (070) files use.
+        AmericanInhouse = 7
+        VclIntegritySystems = 8
+        VclProthmanFilePrint = 9
     End Enum
 
 
@@ -3275,6 +3395,10 @@ Public Class Enums
         ' Names the AP classes (035, 073) use that no member above stands for.
         MCB = 12
         LateChargeCollection = 13
+        ' Names the BelteLin (070) files use.
+        ACH = 14
+        Lockbox = 15
+        Rental = 16
     End Enum
 
 

@@ -40,6 +40,23 @@ Public Class ClientBillingRecord
     Private mDefaultStatementLateDay As Integer
     Private mIsDefaultTAcct As Boolean
 
+    ''' <summary>
+    ''' How a billing record's amount is billed (CalcType). 0 bills the amount as it is; -1 splits
+    ''' it over the record's units (coupons); -2 bills it per square foot of the total; -3 times the
+    ''' unit's billing value; a positive CalcType is a percent parameter of the unit. The values
+    ''' -5 and below are the coupon-only kinds that the billing loader leaves as they are.
+    ''' </summary>
+    Public Enum CalculationTypes
+        FlatAmount = 0
+        FlatPerUnit = -1
+        PerSF = -2
+        PerUnit = -3
+        PerSF_Direct = -5
+        PercentOfTotalGrouping = -6
+        Closing = -7
+        FixedAmountOverride = -8
+    End Enum
+
     Public Enum RoundingOptions
         DoNotRound = 0
         RoundToNearestDollar = 1

@@ -47,7 +47,7 @@ Public Class ACHFileGeneration
     Public Function BuildNachaFile(ByRef erMsg As String, ByRef fp As String, ByRef dsClients As DataSet, ByRef curBank As Bank, achEndDate As Date, ACHDescription As String, EntryDate As Date, OneTimeEntries As Boolean, bAutomated As Boolean, cnString As String, wsURLstr As String, cnType As ConnectionTypes, bInputFileName As String, bRunAutoApplication As Boolean, cf As BankFormatTypes) As Boolean
         ' Canadian banks go to the separate builder, passing this instance's unbalanced flag.
         ' Nothing below runs for them.
-        If cf = BankFormatTypes.CAN Then
+        If cf = BankFormatTypes.Canada Then
             'Build the canadian ACH file
             Return New ACHFileGenerationCAN(mUnBalanced).BuildNachaFileCAN(erMsg, fp, dsClients, curBank, achEndDate, ACHDescription, EntryDate, OneTimeEntries, bAutomated, cnString, wsURLstr, cnType, bInputFileName, bRunAutoApplication)
         Else
@@ -125,17 +125,17 @@ Public Class ACHFileGeneration
                             Dim ns As New NonStandardACHSetting(sr)
 
                             Select Case ns.SettingType
-                                Case NonStandardACHSettings.SettingType.RecordOneFileModifier
+                                Case NonStandardACHSettings.SettingType.R1FileModifier
                                     rec1.FileModifier = ns.OverrideValue
-                                Case NonStandardACHSettings.SettingType.RecordOneDestinationRoutingNumber
+                                Case NonStandardACHSettings.SettingType.R1ImmedDest
                                     rec1.R1ImmediateDestinationField1 = ns.OverrideValue
-                                Case NonStandardACHSettings.SettingType.RecordOneDestionationName
+                                Case NonStandardACHSettings.SettingType.R1ImmedDestName
                                     rec1.R1ImmediateDestionationNameField1 = ns.OverrideValue
-                                Case NonStandardACHSettings.SettingType.RecordOneImmediateOrigin
+                                Case NonStandardACHSettings.SettingType.R1ImmedOrig
                                     rec1.R1ImmediateOriginField1 = ns.OverrideValue
-                                Case NonStandardACHSettings.SettingType.RecordOneOriginName
+                                Case NonStandardACHSettings.SettingType.R1ImmedOrigName
                                     rec1.R1ImmediateOriginNameField1 = ns.OverrideValue
-                                Case NonStandardACHSettings.SettingType.RecordOneReferenceCode
+                                Case NonStandardACHSettings.SettingType.R1RefCode
                                     rec1.ReferenceCode = ns.OverrideValue
                             End Select
                         Next
@@ -238,7 +238,7 @@ Public Class ACHFileGeneration
                                     End If
                                     batchRecord = New ACHClasses.Record5
                                     If fromWeb Then
-                                        batchRecord.RecordGroup = ACHRecordGroup.WebProcessing
+                                        batchRecord.RecordGroup = ACHRecordGroup.WEB
                                     End If
                                     batchRecord.OneTimeEntries = OneTimeEntries
                                     batchRecord.R5CompanyDescriptionField = achDsc
@@ -270,7 +270,7 @@ Public Class ACHFileGeneration
                                     ' carries over between clients. Unlike the branch above,
                                     ' ACHCompanyID is used here without trimming.
                                     If fromWeb Then
-                                        batchRecord.RecordGroup = ACHRecordGroup.WebProcessing
+                                        batchRecord.RecordGroup = ACHRecordGroup.WEB
                                     End If
                                     batchRecord.OneTimeEntries = OneTimeEntries
                                     batchRecord.R5CompanyDescriptionField = achDsc
@@ -598,7 +598,7 @@ Public Class ACHFileGeneration
     <STAThread>
     <HasTelemetry("ACH", "Generate ACH File")>
     Public Function BuildNachaFileEnhanced(ByRef erMsg As String, ByRef fp As String, ByRef dsClients As DataSet, ByRef curBank As Bank, achEndDate As Date, ACHDescription As String, EntryDate As Date, OneTimeEntries As Boolean, bAutomated As Boolean, cnString As String, wsURLstr As String, cnType As ConnectionTypes, bInputFileName As String, bRunAutoApplication As Boolean, cf As BankFormatTypes) As Boolean
-        If cf = BankFormatTypes.CAN Then
+        If cf = BankFormatTypes.Canada Then
             'Build the canadian ACH file
             Return New ACHFileGenerationCAN(mUnBalanced).BuildNachaFileCAN(erMsg, fp, dsClients, curBank, achEndDate, ACHDescription, EntryDate, OneTimeEntries, bAutomated, cnString, wsURLstr, cnType, bInputFileName, bRunAutoApplication)
         Else
@@ -656,17 +656,17 @@ Public Class ACHFileGeneration
                             Dim ns As New NonStandardACHSetting(sr)
 
                             Select Case ns.SettingType
-                                Case NonStandardACHSettings.SettingType.RecordOneFileModifier
+                                Case NonStandardACHSettings.SettingType.R1FileModifier
                                     rec1.FileModifier = ns.OverrideValue
-                                Case NonStandardACHSettings.SettingType.RecordOneDestinationRoutingNumber
+                                Case NonStandardACHSettings.SettingType.R1ImmedDest
                                     rec1.R1ImmediateDestinationField1 = ns.OverrideValue
-                                Case NonStandardACHSettings.SettingType.RecordOneDestionationName
+                                Case NonStandardACHSettings.SettingType.R1ImmedDestName
                                     rec1.R1ImmediateDestionationNameField1 = ns.OverrideValue
-                                Case NonStandardACHSettings.SettingType.RecordOneImmediateOrigin
+                                Case NonStandardACHSettings.SettingType.R1ImmedOrig
                                     rec1.R1ImmediateOriginField1 = ns.OverrideValue
-                                Case NonStandardACHSettings.SettingType.RecordOneOriginName
+                                Case NonStandardACHSettings.SettingType.R1ImmedOrigName
                                     rec1.R1ImmediateOriginNameField1 = ns.OverrideValue
-                                Case NonStandardACHSettings.SettingType.RecordOneReferenceCode
+                                Case NonStandardACHSettings.SettingType.R1RefCode
                                     rec1.ReferenceCode = ns.OverrideValue
                             End Select
                         Next
@@ -999,7 +999,7 @@ Public Class ACHFileGeneration
                             End If
                             batchRecord = New ACHClasses.Record5
                             If fromWeb Then
-                                batchRecord.RecordGroup = ACHRecordGroup.WebProcessing
+                                batchRecord.RecordGroup = ACHRecordGroup.WEB
                             End If
                             batchRecord.OneTimeEntries = OneTimeEntries
                             batchRecord.R5CompanyDescriptionField = achDsc
@@ -1020,7 +1020,7 @@ Public Class ACHFileGeneration
                             'new record - shouldn't happen
                             batchRecord = New ACHClasses.Record5
                             If fromWeb Then
-                                batchRecord.RecordGroup = ACHRecordGroup.WebProcessing
+                                batchRecord.RecordGroup = ACHRecordGroup.WEB
                             End If
                             batchRecord.OneTimeEntries = OneTimeEntries
                             batchRecord.R5CompanyDescriptionField = achDsc
@@ -1299,17 +1299,17 @@ Public Class ACHFileGeneration
                         Dim ns As New NonStandardACHSetting(sr)
 
                         Select Case ns.SettingType
-                            Case NonStandardACHSettings.SettingType.RecordOneFileModifier
+                            Case NonStandardACHSettings.SettingType.R1FileModifier
                                 rec1.FileModifier = ns.OverrideValue
-                            Case NonStandardACHSettings.SettingType.RecordOneDestinationRoutingNumber
+                            Case NonStandardACHSettings.SettingType.R1ImmedDest
                                 rec1.R1ImmediateDestinationField1 = ns.OverrideValue
-                            Case NonStandardACHSettings.SettingType.RecordOneDestionationName
+                            Case NonStandardACHSettings.SettingType.R1ImmedDestName
                                 rec1.R1ImmediateDestionationNameField1 = ns.OverrideValue
-                            Case NonStandardACHSettings.SettingType.RecordOneImmediateOrigin
+                            Case NonStandardACHSettings.SettingType.R1ImmedOrig
                                 rec1.R1ImmediateOriginField1 = ns.OverrideValue
-                            Case NonStandardACHSettings.SettingType.RecordOneOriginName
+                            Case NonStandardACHSettings.SettingType.R1ImmedOrigName
                                 rec1.R1ImmediateOriginNameField1 = ns.OverrideValue
-                            Case NonStandardACHSettings.SettingType.RecordOneReferenceCode
+                            Case NonStandardACHSettings.SettingType.R1RefCode
                                 rec1.ReferenceCode = ns.OverrideValue
                         End Select
                     Next

@@ -572,7 +572,7 @@ Public Class ARAutomation
                 ' Only payment-type lines are applied. clientid ends as the client of the last
                 ' one, which is the group's client because the group key includes the client.
                 For Each t As ARTransaction In tp.ARTransactions
-                    If t.PostingCode(LocalDT).Type = AlmeVo.Enums.PostingCodeTypes.Payment Then
+                    If t.PostingCode(LocalDT).Type = AlmeVo.Enums.PostingCodeTypes.Payments Then
                         arTransIDs.Add(t.ID)
                         clientid = t.ClientID
                     End If
@@ -1074,7 +1074,7 @@ Public Class ARAutomation
                             If dr.Table.Columns.Contains("ARBasis") Then
                                 If abBasis <> xNullFunctions.iNull(dr("ARBasis"), 0, True) Then
                                     Try
-                                        LocalDT.InsertError(StaticObjects.Classes.Enums.ErrorLogTypes.Information, "AR Basis Mismatch, ClientID: " & ClientID.ToString, "")
+                                        LocalDT.InsertError(StaticObjects.Classes.Enums.ErrorLogTypes.ARBasisMismatchOnApplication, "AR Basis Mismatch, ClientID: " & ClientID.ToString, "")
                                     Catch ex As Exception
 
                                     End Try
@@ -1102,7 +1102,7 @@ Public Class ARAutomation
                             dr("Amount") = PaymentBalance
                             drDebit("Amount") = ChargeBalance - appliedAmount
 
-                            Dim ap As New AppliedPayment(AppliedPayment.AppliedPaymentApplicationTypes.Automatic)
+                            Dim ap As New AppliedPayment(AppliedPayment.AppliedPaymentApplicationTypes.AutoEntry)
                             ap.Amount = appliedAmount
                             ap.ARTransChargeID = xNullFunctions.iNull(drDebit("ArTransactionID"), 0, True)
                             ap.ARTransPaymentID = xNullFunctions.iNull(dr("ArTransactionID"), 0, True)
@@ -1279,7 +1279,7 @@ Public Class ARAutomation
 
                 For Each dr As DataRow In ds.Tables("OpenDelinquencyProcesses").Select("DelinquentAmount = 0")
                     If xNullFunctions.bNull(dr("AutoClose")) Then
-                        Dim mDA As New DelinquencyAction(xNullFunctions.iNull(dr("DelinquencyID")), 0)
+                        Dim mDA As New DelinquencyAction(CInt(xNullFunctions.iNull(dr("DelinquencyID"))), 0)
                         mDA.Action = "Auto close delinquency process. Balance of $0.00"
                         mDA.ActionDate = Date.Today
 
@@ -1396,7 +1396,7 @@ Public Class ARAutomation
                                 dr("Amount") = PaymentBalance
                                 drDebit("Amount") = ChargeBalance - appliedAmount
 
-                                Dim ap As New AppliedPayment(AppliedPayment.AppliedPaymentApplicationTypes.Automatic)
+                                Dim ap As New AppliedPayment(AppliedPayment.AppliedPaymentApplicationTypes.AutoEntry)
                                 ap.Amount = appliedAmount
                                 ap.ARTransChargeID = xNullFunctions.iNull(drDebit("ArTransactionID"), 0, True)
                                 ap.ARTransPaymentID = xNullFunctions.iNull(dr("ArTransactionID"), 0, True)
@@ -1443,9 +1443,9 @@ Public Class ARAutomation
                         sql = "EXEC [LoadDelinquencyOpenProcessesByUnitAccount] " & xNullFunctions.iNull(myUnitAccountID, 1, True) & "," & xNullFunctions.iNull(ClientID, 1, True)
                         If Not LocalDT.SelectFill(sql, "OpenDelinquencyProcesses", dsd, erMsg) Then Return False
 
-                        For Each dr As DataRow In dsd.Tables("OpenDelinquencyProcesses").Select("DelinquentAmount = 0")
-                            If xNullFunctions.bNull(dr("AutoClose")) Then
-                                Dim mDA As New DelinquencyAction(xNullFunctions.iNull(dr("DelinquencyID")), 0)
+                        For Each drOpen As DataRow In dsd.Tables("OpenDelinquencyProcesses").Select("DelinquentAmount = 0")
+                            If xNullFunctions.bNull(drOpen("AutoClose")) Then
+                                Dim mDA As New DelinquencyAction(CInt(xNullFunctions.iNull(drOpen("DelinquencyID"))), 0)
                                 mDA.Action = "Auto close delinquency process. Balance of $0.00"
                                 mDA.ActionDate = Date.Today
 
@@ -1541,7 +1541,7 @@ Public Class ARAutomation
                             dr("Amount") = PaymentBalance
                             dr2("Amount") = ChargeBalance - appliedAmount
 
-                            Dim ap As New AppliedPayment(AppliedPayment.AppliedPaymentApplicationTypes.Automatic)
+                            Dim ap As New AppliedPayment(AppliedPayment.AppliedPaymentApplicationTypes.AutoEntry)
                             ap.Amount = appliedAmount
                             ap.ARTransChargeID = xNullFunctions.iNull(dr2("ArTransactionID"), 0, True)
                             ap.ARTransPaymentID = xNullFunctions.iNull(dr("ArTransactionID"), 0, True)
@@ -1597,7 +1597,7 @@ Public Class ARAutomation
 
                 For Each dr As DataRow In dsd.Tables("OpenDelinquencyProcesses").Select("DelinquentAmount = 0")
                     If xNullFunctions.bNull(dr("AutoClose")) Then
-                        Dim mDA As New DelinquencyAction(xNullFunctions.iNull(dr("DelinquencyID")), 0)
+                        Dim mDA As New DelinquencyAction(CInt(xNullFunctions.iNull(dr("DelinquencyID"))), 0)
                         mDA.Action = "Auto close delinquency process. Balance of $0.00"
                         mDA.ActionDate = Date.Today
 

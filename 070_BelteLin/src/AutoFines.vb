@@ -147,7 +147,7 @@ Public Class AutoFines
         Dim s As String = ""
         Try
             'get the next batch id
-            If Not GetNextBatchID(Enums.BatchType.SystemAutoFine, "Auto Fines", Now(), "", localDT, iBatch, erMsg) Then
+            If Not GetNextBatchID(Enums.BatchTypes.SystemAutoFine, "Auto Fines", Now(), "", localDT, iBatch, erMsg) Then
                 Return False
             End If
 
@@ -327,7 +327,7 @@ Public Class AutoFines
                                     .Description = CategoryName & " - " & ItemName & " (" & ViolationNumber & ")"
                                     .PostingDate = FineDates
                                     .RefNumber = ""
-                                    .Source = Enums.TransactionSources.AutoFine
+                                    .Source = Enums.TransactionSources.AutoFines
                                     .SplitLinkID = 0
                                     .TAcctID = fiArt.ComplianceTAcctID
                                     .UnitAccountID = UnitAccountID
@@ -369,12 +369,12 @@ Public Class AutoFines
                                     With va
                                         .Action = "Assessed fine in the amount of:  " & FormatCurrency(FineAmount) & " (auto fine)."
                                         .ActionDate = FineDates
-                                        .ActionType = Enums.ViolationActions.Fine
+                                        .ActionType = Enums.ViolationActions.Fined
                                         .Author = gUsr.DisplayFL
                                         .Printed = False
                                         ' The action is linked to the saved fine through
                                         ' FineID, so the fine must be saved first.
-                                        .RefType = Enums.ViolationActionReferenceTypes.FineID
+                                        .RefType = Enums.ViolationActionReferenceTypes.Fine
                                         .RefID = fi.FineID
                                         .Source = Common_Objects.Violation.ViolationSources.System
                                         .StageID = 0

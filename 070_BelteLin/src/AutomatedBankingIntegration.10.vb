@@ -136,29 +136,29 @@ Partial Public Class AutomatedBankingIntegration
 
                     AddLog("Running Lockbox Import Process")
 
-                    If au.RunLockboxImportProc(clientname:=bankIntegrationPartner.CompanyName,
-                                                       dataTable:=lockboxRecords,
-                                                       lockID:=i,
-                                                       description:=description,
+                    If au.RunLockboxImportProc(strImportDefinitionName:=bankIntegrationPartner.CompanyName,
+                                                       dtInput:=lockboxRecords,
+                                                       TransCount:=i,
+                                                       OptionalDescription:=description,
                                                        cnString:=d.ConnectionString,
-                                                       wsURL:=d.URL,
+                                                       wsURLStr:=d.URL,
                                                        cnType:=d.ConnectionType,
-                                                       waveSynch:=False,
-                                                       gBatchId:=0,
-                                                       lbSource:=Enums.LockboxSources.EFDirect,
-                                                       userID:=lockboxID,
+                                                       bRunPaymentApplications:=False,
+                                                       LockboxFileID:=0,
+                                                       source:=Enums.LockboxSources.EFDirect,
+                                                       NewReportID:=lockboxID,
                                                        bankBatchID:=bb.BankBatchID,
-                                                       eMessage:=eMessage) Then
+                                                       erMsg:=eMessage) Then
 
                         AddLog("RunLockboxImportProc completed without returning any errors.")
 
                         ' The lockbox file is written only when the import reports success.
-                        CreateLockboxFile(ar:=au,
+                        CreateLockboxFile(ara:=au,
                                           bankId:=bb.BankID,
-                                          lockID:=i,
-                                          pocid:=POCID,
-                                          importDirectory:=inputFolderPath,
-                                          data:=lockboxRecords)
+                                          tranCount:=i,
+                                          lboxFileId:=POCID,
+                                          folderPath:=inputFolderPath,
+                                          lbTable:=lockboxRecords)
 
                     Else
                         '--This is so we can post again once the issue has been resolved.
@@ -176,7 +176,7 @@ Partial Public Class AutomatedBankingIntegration
                               $"Lockbox for this batch ({bb.BatchDate.ToShortDateString}) failed for the following reason:  {ex.Message}",
                               POCID,
                               0,
-                              Enums.AlertSourceTypes.AutomatedBanking,
+                              Enums.AlertSourceTypes.AutomatedBankingIntegration,
                               d.ConnectionString,
                               d.URL,
                               d.ConnectionType,
@@ -195,7 +195,7 @@ Partial Public Class AutomatedBankingIntegration
                                      $"This batch ({bb.BatchDate.ToShortDateString}) had no lockbox records to process.",
                                      POCID,
                                      0,
-                                     Enums.AlertSourceTypes.AutomatedBanking,
+                                     Enums.AlertSourceTypes.AutomatedBankingIntegration,
                                      d.ConnectionString,
                                      d.URL,
                                      d.ConnectionType,
@@ -230,7 +230,7 @@ Partial Public Class AutomatedBankingIntegration
                                      successMessage,
                                      POCID,
                                      lockboxID,
-                                     Enums.AlertSourceTypes.AutomatedBanking,
+                                     Enums.AlertSourceTypes.AutomatedBankingIntegration,
                                      d.ConnectionString,
                                      d.URL,
                                      d.ConnectionType,

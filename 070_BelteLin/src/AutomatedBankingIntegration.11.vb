@@ -31,11 +31,11 @@ Partial Public Class AutomatedBankingIntegration
 
 
 
-    Private Function LoadLockboxRecords(bankBatchId As Integer, bankId As Integer) As List(Of LockboxRecord)
+    Private Function LoadLockboxRecords(bankBatchId As Integer, bankId As Integer) As List(Of Common_Objects.LockboxRecord)
         Dim ds As New DataSet
-        Dim result As New List(Of LockboxRecord)
+        Dim result As New List(Of Common_Objects.LockboxRecord)
 
-        Using ldt As New Data(mCNString, mWSURL, mCNType)
+        Using ldt As New CaliberData.Data(mCNString, mWSURL, mCNType)
             Dim sError As String = ""
             Dim params(1) As OleDbParameter
             params(0) = BuildParam.BuildParam(OleDbType.Integer, bankBatchId, "@in_BankBatchID")
@@ -49,7 +49,7 @@ Partial Public Class AutomatedBankingIntegration
 
         ' Any column missing from the result is skipped, not treated as an error.
         For Each dr As DataRow In ds.Tables("LR").Rows
-            Dim lR As New LockboxRecord(dr)
+            Dim lR As New Common_Objects.LockboxRecord(dr)
             ' Optional columns are read only when the procedure returns them. A missing column
             ' leaves that property at its LockboxRecord default.
             If ds.Tables("LR").Columns.Contains("ClientID") Then lR.ClientID = CInt(xNullFunctions.iNull(dr("ClientID")))
@@ -62,7 +62,7 @@ Partial Public Class AutomatedBankingIntegration
         Return result
     End Function
 
-    Private Function GetNullDocCount(bankBatchId As Integer, ldt As Data) As Integer
+    Private Function GetNullDocCount(bankBatchId As Integer, ldt As CaliberData.Data) As Integer
         Dim sError As String = ""
         Dim nullDocCount As Integer
         ' Counts only non-deleted reports linked to this bank batch whose DocBlob is still NULL.
@@ -84,7 +84,7 @@ Partial Public Class AutomatedBankingIntegration
     ''' Counts distinct BankDataSource values for the batch, not rows. For example, five records
     ''' from two sources give 2.
     ''' </summary>
-    Private Function GetLockboxRecordCount(bankBatchId As Integer, ldt As Data) As Integer
+    Private Function GetLockboxRecordCount(bankBatchId As Integer, ldt As CaliberData.Data) As Integer
         Dim sError As String = ""
         Dim count As Integer
         Dim sql As String = String.Format("SELECT COUNT(DISTINCT BankDataSource) FROM LockboxRecords WHERE BankBatchID = {0}", bankBatchId)
@@ -99,7 +99,7 @@ Partial Public Class AutomatedBankingIntegration
 
         Return count
     End Function
-    Private Function GetLockboxReportCount(bankBatchID As Integer, ldt As Data) As Integer
+    Private Function GetLockboxReportCount(bankBatchID As Integer, ldt As CaliberData.Data) As Integer
         Dim sError As String = ""
         Dim reportCount As Integer
         ' Counts non-deleted reports reached through the bank batch to lockbox file links. Reports
@@ -132,7 +132,7 @@ Partial Public Class AutomatedBankingIntegration
             End Try
         End If    'still going to try to match documents
 
-        Using ldt As New Data(mCNString, mWSURL, mCNType)
+        Using ldt As New CaliberData.Data(mCNString, mWSURL, mCNType)
             ' Records are marked posted one at a time with no transaction. If one update fails,
             ' the exception leaves earlier rows already posted.
             For Each dr As DataRow In lbTable.Rows
@@ -233,7 +233,7 @@ Partial Public Class AutomatedBankingIntegration
     End Class
 
     Public Class ELMENIALockboxRecord
-        Inherits LockboxRecord
+        Inherits Common_Objects.LockboxRecord
 
         ''' <summary>
         ''' Builds an unsaved record: every identifier the database assigns is 0, and Matched and
@@ -277,9 +277,9 @@ Partial Public Class AutomatedBankingIntegration
         Public BatchID As Integer = 0
     End Class
 
-    Private Function BankBatchDownloadedSuccessfully(bankBatch As BankBatch) As Boolean
+    Private Function BankBatchDownloadedSuccessfully(bankBatch As Integrations.Banking.BankBatch) As Boolean
         Dim rval As Boolean
-        Using ldt As New Data(mCNString, mWSURL, mCNType)
+        Using ldt As New CaliberData.Data(mCNString, mWSURL, mCNType)
             Dim sError As String = ""
 
             ' The query itself filters on Success = 1, so a batch with no successful row yields
@@ -298,7 +298,7 @@ Partial Public Class AutomatedBankingIntegration
     Private Function WriteUsedLockbox(filename As String, userId As Integer, bankBatchId As Integer) As Integer
         Dim lockboxFileId As Integer
 
-        Dim ldt As New Data(mCNString, mWSURL, mCNType)
+        Dim ldt As New CaliberData.Data(mCNString, mWSURL, mCNType)
         ' The file row is written first because the link insert needs the id it returns.
         lockboxFileId = WriteUsedLockboxFile(filename, userId)
         LinkBankBatchToLockboxFile(lockboxFileId, bankBatchId)
@@ -310,7 +310,7 @@ Partial Public Class AutomatedBankingIntegration
         Dim retVal As Integer
         Dim sError As String = ""
 
-        Using ldt As New Data(mCNString, mWSURL, mCNType)
+        Using ldt As New CaliberData.Data(mCNString, mWSURL, mCNType)
             ' Single quotes are doubled so the file name stays one SQL literal. For example,
             ' O'Neil.txt is sent as 'O''Neil.txt'.
             If Not ldt.SelectScalarInteger(String.Format("EXEC WriteUsedLockboxFile '{0}', {1}", Replace(filename, "'", "''"), userId), retVal, sError) Then Throw New Exception("Failed to Write LB File: " & sError)
@@ -322,7 +322,7 @@ Partial Public Class AutomatedBankingIntegration
     Private Sub LinkBankBatchToLockboxFile(lockboxFileId As Integer, bankBatchId As Integer)
         Dim sError As String = ""
 
-        Using ldt As New Data(mCNString, mWSURL, mCNType)
+        Using ldt As New CaliberData.Data(mCNString, mWSURL, mCNType)
             ' Each call inserts a new link row for the file and bank batch pair.
             If Not ldt.ExecuteSQL(String.Format("INSERT INTO LinkBankBatchToLockboxFile (LBFileID, BBID) VALUES ({0}, {1})", lockboxFileId, bankBatchId), sError) Then Throw New Exception("Failed to link lockbox to bank batch: " & sError)
         End Using
@@ -331,7 +331,7 @@ Partial Public Class AutomatedBankingIntegration
     Private Function GetDatesForProcessedBankBatches(bankId As Integer, startDate As Date) As List(Of Date)
         Dim batchDates As New List(Of Date)
 
-        Using ldt As New Data(mCNString, mWSURL, mCNType)
+        Using ldt As New CaliberData.Data(mCNString, mWSURL, mCNType)
             Dim ds As New DataSet
             Dim sError As String = ""
             Dim params(1) As OleDbParameter    '0 based

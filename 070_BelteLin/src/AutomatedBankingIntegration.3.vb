@@ -35,7 +35,7 @@ Partial Public Class AutomatedBankingIntegration
             Dim prms() As OleDb.OleDbParameter
 
             prms = New ArrayList(New OleDb.OleDbParameter() {
-                                BuildParam(OleDb.OleDbType.Integer, BankBatchID, "@BankBatchID", ParameterDirection.Input, 0)
+                                BuildParam.BuildParam(OleDb.OleDbType.Integer, BankBatchID, "@BankBatchID", ParameterDirection.Input, 0)
                             }).ToArray(GetType(OleDb.OleDbParameter))
 
             ' Validation must succeed before anything is rebuilt. Its "Tot" result set is never
@@ -190,7 +190,7 @@ Partial Public Class AutomatedBankingIntegration
                     ' A report with no BankBatchID is skipped without an error.
                     If bbid > 0 Then
                         prms = New ArrayList(New OleDb.OleDbParameter() {
-                                                BuildParam(OleDb.OleDbType.Integer, bbid, "@BankBatchID", ParameterDirection.Input, 0)
+                                                BuildParam.BuildParam(OleDb.OleDbType.Integer, bbid, "@BankBatchID", ParameterDirection.Input, 0)
                                             }).ToArray(GetType(OleDb.OleDbParameter))
 
                         ds = New DataSet

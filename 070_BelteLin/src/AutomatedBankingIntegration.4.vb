@@ -99,7 +99,7 @@ Partial Public Class AutomatedBankingIntegration
                             If bankBatch Is Nothing Then
                                 ' A new batch is saved before any lockbox record refers to it. Its
                                 ' processed counts start at zero.
-                                bankBatch = New BankBatch(BankBatch.BankBatchSources.AllianceAPI, BankID, iUserRefID, batch.BatchID, batch.BatchDate, batch.AttributeDataCount, batch.LockboxCheckCount, 0, 0, 0, 0)
+                                bankBatch = New BankBatch(BankBatch.BankBatchSources.ELMENIA, BankID, iUserRefID, batch.BatchID, batch.BatchDate, batch.AttributeDataCount, batch.LockboxCheckCount, 0, 0, 0, 0)
                                 If Not bankBatch.Save(data, eMsg) Then
                                     Return False
                                 End If

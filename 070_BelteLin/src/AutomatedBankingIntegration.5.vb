@@ -74,7 +74,7 @@ Partial Public Class AutomatedBankingIntegration
 
                 'Load the associated lockbox record to the chargeback.
                 Try
-                    Dim lr As Integrations.Banking.LockboxRecord = CommonFunctions.GetLockboxRecordByAllianceTransactionId(id, ldt)
+                    Dim lr As Common_Objects.LockboxRecord = CommonFunctions.GetLockboxRecordByAllianceTransactionId(id, ldt)
 
                     If Not lr Is Nothing Then
                         ' From here on, id is the AR transaction id when a lockbox record matches.

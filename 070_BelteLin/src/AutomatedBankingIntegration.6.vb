@@ -154,8 +154,8 @@ Partial Public Class AutomatedBankingIntegration
             sFilePath = inputFolderPath & "report" & Date.Today.Day & Date.Today.Month & Date.Today.Year & Date.Now.Hour & Date.Now.Minute & Date.Now.Second & Date.Now.Millisecond & Date.Now.Ticks & gUsr.RefID & ".pdf"
             iStep += 1
             erMsg &= iStep.ToString & vbCrLf
-            If File.Exists(sFilePath) Then
-                File.Delete(sFilePath)
+            If System.IO.File.Exists(sFilePath) Then
+                System.IO.File.Delete(sFilePath)
             End If
             iStep += 1
             erMsg &= iStep.ToString & vbCrLf
@@ -209,7 +209,7 @@ Partial Public Class AutomatedBankingIntegration
     End Function
 
 
-    Private Function RecordAlreadyPostedTALBEROIx(ByRef lr As LockboxRecord, ByVal ad As AttributeData, ByVal bUsePriorAccountNumbers As Boolean, ByRef ldt As CaliberData.Data) As Boolean
+    Private Function RecordAlreadyPostedTALBEROIx(ByRef lr As LockboxRecord, ByVal ad As TALBERO.DataVault.Sdk.AttributeData, ByVal bUsePriorAccountNumbers As Boolean, ByRef ldt As CaliberData.Data) As Boolean
         Dim bIsAlreadyPosted As Boolean = True
         Dim erMsg As String = ""
         Dim cmdText As String = ""
@@ -242,7 +242,7 @@ Partial Public Class AutomatedBankingIntegration
         Return True
     End Function
 
-    Private Function FindMatchingAccountQUAVENO(ByRef lr As LockboxRecord, ByVal ad As AttributeData, ByVal talberoAllowPriorAccountNumbers As Boolean, ByVal talberoUseSpecifiedPostingDate As Boolean, ByVal talberoSpecifiedPostingDate As Date, ByVal talberoDescription As String, ByRef ldt As CaliberData.Data, ByRef eMsg As String) As Boolean
+    Private Function FindMatchingAccountQUAVENO(ByRef lr As LockboxRecord, ByVal ad As TALBERO.DataVault.Sdk.AttributeData, ByVal talberoAllowPriorAccountNumbers As Boolean, ByVal talberoUseSpecifiedPostingDate As Boolean, ByVal talberoSpecifiedPostingDate As Date, ByVal talberoDescription As String, ByRef ldt As CaliberData.Data, ByRef eMsg As String) As Boolean
         'A QUAVENO posts in some ways to specific account
         'assocID may be a valid client IDX or a association ID in AO
         'assocID (association id) is a valid assocID in AO 

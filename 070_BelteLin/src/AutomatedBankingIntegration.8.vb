@@ -407,8 +407,8 @@ Partial Public Class AutomatedBankingIntegration
                 sFilePath += ("AutoRec" & myDate.Replace("/", "-") & ".xml")
                 ' The file is deleted first because FileMode.CreateNew throws when the file
                 ' already exists. A new download replaces any earlier file for the same date.
-                If File.Exists(sFilePath) Then
-                    File.Delete(sFilePath)
+                If System.IO.File.Exists(sFilePath) Then
+                    System.IO.File.Delete(sFilePath)
                 End If
                 Dim fs As FileStream = New FileStream(sFilePath, FileMode.CreateNew)
                 Dim myStream As StreamWriter = New StreamWriter(fs)
@@ -477,8 +477,8 @@ Partial Public Class AutomatedBankingIntegration
                     filePath += filename
 
 
-                    If File.Exists(filePath) Then
-                        File.Delete(filePath)
+                    If System.IO.File.Exists(filePath) Then
+                        System.IO.File.Delete(filePath)
                     End If
                     Dim fs As FileStream = New FileStream(filePath, FileMode.CreateNew)
 
@@ -619,10 +619,10 @@ Partial Public Class AutomatedBankingIntegration
                     ' succeed. If the delete throws, the name switches to basefilename with
                     ' "(1)", "(2)" and so on until a free name is found. A later pass then
                     ' tries the numbered name again, not the base name.
-                    Do While File.Exists(targetName + inputFileName + outputfileExt)
+                    Do While System.IO.File.Exists(targetName + inputFileName + outputfileExt)
 
                         Try ' Problem with this is maus files end up with non sequential name thus kills the iteration .. prompting for file to be written on the first file just to match
-                            File.Delete(targetName + inputFileName + outputfileExt)
+                            System.IO.File.Delete(targetName + inputFileName + outputfileExt)
 
                         Catch ex As Exception
                             inputFileName = basefilename + "(" + fileCount.ToString + ")"

@@ -62,11 +62,11 @@ Partial Public Class ClientCouponOutput
                             Dim accntnumm As String = GetAccountNumber(cbRec.ClientID, CBool(bNull(cbr("RemoveTAcctExtension"))), accnt, cbRec.TAcctID)
                             Dim tAccountNumber As String = ""
                             If CInt(iNull(cbr("LockboxType"))) = Common_Objects.Enums.LockboxConsolidationTypes.LockboxSelectedAccountBAM080081 Then
-                                tAccountNumber = Functions.PadValueLeft(cbRec.BACSuffixNumber, 4) & accnt & GetTAcctNumber(cbRec.TAcctID, True)
+                                tAccountNumber = SharedObjects.Functions.PadValueLeft(cbRec.BACSuffixNumber, 4) & accnt & GetTAcctNumber(cbRec.TAcctID, True)
                             Else
                                 tAccountNumber = accntnumm
                             End If
-                            s.Add(Functions.PadValueLeft(cbRec.BACClientNumber, 4) & Functions.PadValueLeft(cbRec.BACSuffixNumber, 4))
+                            s.Add(SharedObjects.Functions.PadValueLeft(cbRec.BACClientNumber, 4) & SharedObjects.Functions.PadValueLeft(cbRec.BACSuffixNumber, 4))
                             s.Add(tAccountNumber)
 
                             Dim UnitName As String = ""

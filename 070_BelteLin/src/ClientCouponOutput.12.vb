@@ -117,18 +117,18 @@ Partial Public Class ClientCouponOutput
                         End If
 
                         Dim AmountDue As Decimal = 0
-                        If cbr.CalcType = ClientBillingRecord.CalculationType.FlatAmount Then
+                        If cbr.CalcType = ClientBillingRecord.CalculationTypes.FlatAmount Then
                             AmountDue = RoundCurrency(cbr.Rounding, Math.Round(cbr.Amount, 2))
-                        ElseIf cbr.CalcType = ClientBillingRecord.CalculationType.COSMEFlatPerUnit Then
+                        ElseIf cbr.CalcType = ClientBillingRecord.CalculationTypes.FlatPerUnit Then
                             ' A zero unit total counts as 1, so the full amount is billed
                             ' instead of dividing by zero. Example: 1200.00 over 12 units is
                             ' 100.00.
                             AmountDue = RoundCurrency(cbr.Rounding, Math.Round(CDec(cbr.Amount / IIf(totalCosmeton = 0, 1, totalCosmeton)), 2))
-                        ElseIf cbr.CalcType = ClientBillingRecord.CalculationType.PerSF Then
+                        ElseIf cbr.CalcType = ClientBillingRecord.CalculationTypes.PerSF Then
                             AmountDue = RoundCurrency(cbr.Rounding, Math.Round(CDec(dPerSFTotalOwed * AlmeVo.xNullFunctions.iNull(dr("BillableSQFT"))), 2))
-                        ElseIf cbr.CalcType = ClientBillingRecord.CalculationType.PerUnit Then
+                        ElseIf cbr.CalcType = ClientBillingRecord.CalculationTypes.PerUnit Then
                             AmountDue = RoundCurrency(cbr.Rounding, Math.Round(CDec(cbr.Amount * AlmeVo.xNullFunctions.decNull(dr("BillingValue"))), 2))
-                        ElseIf cbr.CalcType > ClientBillingRecord.CalculationType.FlatAmount Then
+                        ElseIf cbr.CalcType > ClientBillingRecord.CalculationTypes.FlatAmount Then
                             AmountDue = RoundCurrency(cbr.Rounding, Math.Round(cbr.Amount * (AlmeVo.xNullFunctions.decNull(dr("PercentValue")) / 100), 2))
                         End If
 
@@ -150,15 +150,15 @@ Partial Public Class ClientCouponOutput
                                 End If
 
                                 For Each drInner As DataRow In (From row As DataRow In indexedBillingRecords(AlmeVo.xNullFunctions.iNull(cbrInner.BillingRecordID, 1)) Where row("Used") Is DBNull.Value Order By row("AccountNumber"))
-                                    If cbrInner.CalcType = ClientBillingRecord.CalculationType.FlatAmount Then
+                                    If cbrInner.CalcType = ClientBillingRecord.CalculationTypes.FlatAmount Then
                                         CouponAmount = cbrInner.Amount
-                                    ElseIf cbrInner.CalcType = ClientBillingRecord.CalculationType.COSMEFlatPerUnit Then
+                                    ElseIf cbrInner.CalcType = ClientBillingRecord.CalculationTypes.FlatPerUnit Then
                                         CouponAmount = RoundCurrency(cbrInner.Rounding, cbrInner.Amount / IIf(totalCosmetonInner = 0, 1, totalCosmetonInner))
-                                    ElseIf cbrInner.CalcType = ClientBillingRecord.CalculationType.PerSF Then
+                                    ElseIf cbrInner.CalcType = ClientBillingRecord.CalculationTypes.PerSF Then
                                         CouponAmount = RoundCurrency(cbrInner.Rounding, CDec(dPerSFTotalOwedInner * AlmeVo.xNullFunctions.iNull(dr("BillableSQFT"))))
-                                    ElseIf cbr.CalcType = ClientBillingRecord.CalculationType.PerUnit Then
+                                    ElseIf cbr.CalcType = ClientBillingRecord.CalculationTypes.PerUnit Then
                                         CouponAmount = RoundCurrency(cbrInner.Rounding, CDec(cbrInner.Amount * AlmeVo.xNullFunctions.decNull(dr("BillingValue"))))
-                                    ElseIf cbrInner.CalcType > ClientBillingRecord.CalculationType.FlatAmount Then
+                                    ElseIf cbrInner.CalcType > ClientBillingRecord.CalculationTypes.FlatAmount Then
                                         CouponAmount = RoundCurrency(cbrInner.Rounding, Math.Round(cbrInner.Amount * (AlmeVo.xNullFunctions.decNull(drInner("PercentValue")) / 100), 2))
                                     End If
                                     drInner("Used") = "X"
@@ -172,7 +172,7 @@ Partial Public Class ClientCouponOutput
                         ' The date is written as MMDDYY. With partial periods it comes from
                         ' the adjusted start.
                         If Not mPartial Then
-                            sLine &= cbr.FirstDueDateFloridaShores
+                            sLine &= cbr.FirstDueDateEvteBex
                         Else
                             Dim formattedStartDate As String = ""
                             formattedStartDate = AlmeVo.xNullFunctions.Ensure2Digits(mPartialStartDate.Month) &

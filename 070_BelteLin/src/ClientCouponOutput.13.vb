@@ -1,4 +1,3 @@
-Imports Common_Objects.Functions
 Imports System.Text.RegularExpressions
 Imports SharedObjects
 Imports SharedObjects.Functions
@@ -112,7 +111,7 @@ Private Function BuildFileBBTStyle(ByVal arCBR As ArrayList, ByVal bdoubleNames 
                         arRow.Add(sLastname)
                         arRow.Add(PadValueLeft(bbtLockbox, 5))
                         If Not mPartial Then
-                            arRow.Add(cbrX.FirstDueDateFloridaShores)
+                            arRow.Add(cbrX.FirstDueDateEvteBex)
                         Else
                             Dim pDueDate$ = ""
                             pDueDate = Ensure2Digits(mPartialStartDate.Month) & Ensure2Digits(mPartialStartDate.Day) & Ensure2DigitYear(mPartialStartDate.Year)

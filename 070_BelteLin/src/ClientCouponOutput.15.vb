@@ -82,7 +82,7 @@ Partial Public Class ClientCouponOutput
                 Return False
             End If
 
-            Dim doc As New Drawing.Printing.PrintDocument
+            Dim doc As New System.Drawing.Printing.PrintDocument
             ' Zero margins make the coupon X/Y offsets below count from the physical page edge.
             doc.DefaultPageSettings.Margins = New System.Drawing.Printing.Margins(0, 0, 0, 0)
             doc.PrinterSettings.DefaultPageSettings.Margins = New System.Drawing.Printing.Margins(0, 0, 0, 0)
@@ -108,7 +108,7 @@ Partial Public Class ClientCouponOutput
                 ' doc set to Nothing by the cleanup at the end of the loop and builds a new one
                 ' here.
                 If doc Is Nothing Then
-                    doc = New Drawing.Printing.PrintDocument
+                    doc = New System.Drawing.Printing.PrintDocument
                     doc.PrinterSettings = pd1.PrinterSettings
                     doc.DefaultPageSettings.Margins = New System.Drawing.Printing.Margins(0, 0, 0, 0)
                     AddHandler doc.PrintPage, AddressOf doc_PrintPage
@@ -175,7 +175,7 @@ Partial Public Class ClientCouponOutput
                             RemoveHandler doc.QueryPageSettings, AddressOf doc_QueryPageSettings
                             doc.Dispose()
                             doc = Nothing
-                            doc = New Drawing.Printing.PrintDocument
+                            doc = New System.Drawing.Printing.PrintDocument
                             doc.PrinterSettings = pd1.PrinterSettings
                             doc.DefaultPageSettings.Margins = New System.Drawing.Printing.Margins(0, 0, 0, 0)
                             AddHandler doc.PrintPage, AddressOf doc_PrintPage
@@ -481,7 +481,7 @@ Partial Public Class ClientCouponOutput
                                         doc.Dispose()
                                         doc = Nothing
                                         GCwrap.Collect()
-                                        doc = New Drawing.Printing.PrintDocument
+                                        doc = New System.Drawing.Printing.PrintDocument
                                         doc.PrinterSettings = pd1.PrinterSettings
 
                                         doc.DefaultPageSettings.Margins = New System.Drawing.Printing.Margins(0, 0, 0, 0)
@@ -497,7 +497,7 @@ Partial Public Class ClientCouponOutput
                                         doc.Dispose()
                                         doc = Nothing
                                         GCwrap.Collect()
-                                        doc = New Drawing.Printing.PrintDocument
+                                        doc = New System.Drawing.Printing.PrintDocument
                                         doc.PrinterSettings = pd1.PrinterSettings
 
                                         doc.DefaultPageSettings.Margins = New System.Drawing.Printing.Margins(0, 0, 0, 0)
@@ -512,7 +512,7 @@ Partial Public Class ClientCouponOutput
 
 
                             Select Case cbr.Frequency
-                                Case AlmeVo.Enums.Frequencies.Yearly
+                                Case AlmeVo.Enums.Frequencies.Annually
                                     dueDate = dueDate.AddMonths(12)
                                 Case AlmeVo.Enums.Frequencies.Monthly
                                     dueDate = dueDate.AddMonths(1)

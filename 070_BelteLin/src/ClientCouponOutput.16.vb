@@ -406,7 +406,7 @@ Partial Public Class ClientCouponOutput
                                         couponDate = couponDate.AddMonths(3)
                                     Case Frequencies.SemiAnnual
                                         couponDate = couponDate.AddMonths(6)
-                                    Case Frequencies.Yearly
+                                    Case Frequencies.Annually
                                         couponDate = couponDate.AddMonths(12)
                                 End Select
 

@@ -69,7 +69,7 @@ Partial Public Class ClientCouponOutput
             Dim resultString As String = ""
             ' A failed query throws with the database message, so a failed lookup is not mistaken
             ' for zero footage.
-            If Not Globals.DT.SelectScalarInteger(CStr(SQLString), SQFootage, resultString) Then
+            If Not Common_Objects.Globals.DT.SelectScalarInteger(CStr(SQLString), SQFootage, resultString) Then
                 Throw New Exception(resultString)
             End If
             ' Zero square footage returns 0 instead of dividing by zero. Otherwise an Amount of
@@ -397,7 +397,7 @@ Partial Public Class ClientCouponOutput
     ''' empty. For example, a,"b" with surrounding spaces comes back as "a,""b""". A Nothing str
     ''' throws and is rethrown after logging.
     ''' </summary>
-    Public Shared Function appendItem(ByVal str As String, ByVal QuoteAllNonBlank As Boolean) As String
+    Public Shared Function appendItem(ByVal str As String, Optional ByVal QuoteAllNonBlank As Boolean = False) As String
         MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "AR.Create Coupons", New Object() {str, QuoteAllNonBlank}, False)
         Dim stpw As Stopwatch = Stopwatch.StartNew()
         Try
@@ -487,7 +487,7 @@ Partial Public Class ClientCouponOutput
                       BuildParam.BuildParam(OleDb.OleDbType.Integer, mClientID, "@ClientID", ParameterDirection.Input, 0),
                       BuildParam.BuildParam(OleDb.OleDbType.Integer, iNull(billingRecordID, 1, True), "@BillingRecordID", ParameterDirection.Input, 0)
                   }.ToArray(GetType(OleDb.OleDbParameter)), OleDb.OleDbParameter())
-            If Not Globals.DT.ExecuteSPFill("[LoadClientCouponTotal]", outputParms, "CDT", ds, erMsg) Then
+            If Not Common_Objects.Globals.DT.ExecuteSPFill("[LoadClientCouponTotal]", outputParms, "CDT", ds, erMsg) Then
                 ' A failed call yields 0 with the reason left in erMsg, so callers cannot tell a
                 ' failed lookup from a real total of zero without checking erMsg.
                 Return 0
@@ -515,12 +515,12 @@ Partial Public Class ClientCouponOutput
             ' The typed From casts every item, so an ArrayList element that is not a
             ' ClientBillingRecord throws here.
             Dim couponCBR = (From cbr As ClientBillingRecord In clientBillingRecords
-                             Where cbr.CalcType = CalcType.Coupon).ToList()
+                             Where cbr.CalcType = ClientBillingRecord.CalculationTypes.FlatPerUnit).ToList()
             Dim cbrCouponTotals = New Dictionary(Of Integer, Integer)()
             For Each cbr In couponCBR
                 ' Records sharing a BillingRecordID are looked up only once. A failed lookup is
                 ' stored as 0.
-                If (Not cbrCouponTotals.ContainsKey(cbr.BillingRecordID)) AndAlso (cbr.CalcType = CalcType.Coupon) Then
+                If (Not cbrCouponTotals.ContainsKey(cbr.BillingRecordID)) AndAlso (cbr.CalcType = ClientBillingRecord.CalculationTypes.FlatPerUnit) Then
                     cbrCouponTotals.Add(cbr.BillingRecordID, getCouponTotal(cbr.BillingRecordID, erMsg))
                 End If
             Next

@@ -258,8 +258,8 @@ Partial Public Class ClientCouponOutput
                 Dim clientFromResponse As QRRequest = qrUrlsResponse.Find(Function(qrClient) qrClient.ClientId = clientId)
 
                 If clientFromResponse IsNot Nothing AndAlso Not String.IsNullOrEmpty(account) AndAlso _
-                   clientFromResponse.Accounts.Where(Function(ca) ca.AccountNumber = account).Any() Then
-                    Dim accountQrUrl As String = clientFromResponse.Accounts.Find(Function(ca) ca.AccountNumber = account).QrUrl
+                   clientFromResponse.Accounts.Where(Function(ca) ca.AccountId = account).Any() Then
+                    Dim accountQrUrl As String = clientFromResponse.Accounts.Find(Function(ca) ca.AccountId = account).QrUrl
 
                     If Not String.IsNullOrWhiteSpace(accountQrUrl) Then
                         Return accountQrUrl

@@ -4,7 +4,6 @@ Imports Microsoft.ApplicationBlocks.Data
 Imports Microsoft.VisualBasic
 Imports System.IO
 Imports Common_Objects
-Imports Common_Objects.Functions
 Imports Common_Objects.Globals
 Imports AlmeVo.xNullFunctions
 Imports AlmeVo.Enums
@@ -45,10 +44,10 @@ Partial Public Class ClientCouponOutput
             ' but it is read only under SquareFeet.
             Dim sfAmount As Decimal = Nothing
             For Each cbr As ClientBillingRecord In arCBR
-                If cbr.CalcType = ClientBillingRecord.CalcTypes.SquareFeet Then sfAmount = GeneratePerSFAmount(cbr, indexedBillingRecords)
+                If cbr.CalcType = ClientBillingRecord.CalculationTypes.PerSF Then sfAmount = GeneratePerSFAmount(cbr, indexedBillingRecords)
                 ' A missing key throws. The exception fails the whole file through the outer
                 ' Catch.
-                If cbr.CalcType = ClientBillingRecord.CalcTypes.OneCoupon Then totalCouponCount = couponTotals(xNullFunctions.iNull(cbr.BillingRecordID, 0, True))
+                If cbr.CalcType = ClientBillingRecord.CalculationTypes.FlatPerUnit Then totalCouponCount = couponTotals(xNullFunctions.iNull(cbr.BillingRecordID, 0, True))
                 ' Order By sorts the whole filtered set before the first row is returned, so rows
                 ' marked Used inside this loop are still visited in this pass. The Used flag only
                 ' affects passes that start later.
@@ -166,18 +165,18 @@ Partial Public Class ClientCouponOutput
 
                         'Mail-out
                         mailOut = 0D
-                        If cbr.CalcType = ClientBillingRecord.CalcTypes.FlatFee Then
+                        If cbr.CalcType = ClientBillingRecord.CalculationTypes.FlatAmount Then
                             mailOut = RoundCurrency(cbr.rounding, Math.Round(cbr.Amount, 2))
-                        ElseIf cbr.CalcType = ClientBillingRecord.CalcTypes.OneCoupon Then
+                        ElseIf cbr.CalcType = ClientBillingRecord.CalculationTypes.FlatPerUnit Then
                             ' The charge is split evenly over the coupon count, and a zero count
                             ' is treated as 1 to avoid dividing by zero. Example: 300.00 over 4
                             ' coupons gives 75.00.
                             mailOut = RoundCurrency(cbr.rounding, (cbr.Amount / IIf(totalCouponCount = 0, 1, totalCouponCount)))
-                        ElseIf cbr.CalcType = ClientBillingRecord.CalcTypes.SquareFeet Then
+                        ElseIf cbr.CalcType = ClientBillingRecord.CalculationTypes.PerSF Then
                             ' Example: a rate of 0.50 per square foot times 1,200 BillableSQFT
                             ' gives 600.00. Null square footage gives 0.
                             mailOut = RoundCurrency(cbr.rounding, sfAmount * xNullFunctions.iNull(vpcRow("BillableSQFT"), 0, True))
-                        ElseIf cbr.CalcType = ClientBillingRecord.CalcTypes.PerUnit Then
+                        ElseIf cbr.CalcType = ClientBillingRecord.CalculationTypes.PerUnit Then
                             mailOut = RoundCurrency(cbr.rounding, xNullFunctions.decNull(vpcRow("BillingValue"), 0, True) * cbr.Amount)
                         ElseIf cbr.CalcType > 0 Then
                             mailOut = RoundCurrency(cbr.rounding, Math.Round(cbr.Amount * (xNullFunctions.decNull(vpcRow("PercentValue"), 0, True) / 100), 2))
@@ -190,16 +189,16 @@ Partial Public Class ClientCouponOutput
                                 Dim mailOut2 As Decimal = 0D
                                 Dim sfAmount2 As Decimal = 0D
                                 Dim totalCouponCount2 As Integer = 0
-                                If cbr2.CalcType = ClientBillingRecord.CalcTypes.SquareFeet Then sfAmount2 = GeneratePerSFAmount(cbr2, indexedBillingRecords)
-                                If cbr2.CalcType = ClientBillingRecord.CalcTypes.OneCoupon Then totalCouponCount2 = couponTotals(xNullFunctions.iNull(cbr.BillingRecordID, 0, True))
+                                If cbr2.CalcType = ClientBillingRecord.CalculationTypes.PerSF Then sfAmount2 = GeneratePerSFAmount(cbr2, indexedBillingRecords)
+                                If cbr2.CalcType = ClientBillingRecord.CalculationTypes.FlatPerUnit Then totalCouponCount2 = couponTotals(xNullFunctions.iNull(cbr.BillingRecordID, 0, True))
                                 For Each vpcRow3 As DataRow In (From row In indexedBillingRecords(xNullFunctions.iNull(cbr2.BillingRecordID, 1, True)) Where row("Used") Is DBNull.Value Order By row!AccountNumber) 'for each qualifying tenant
-                                    If cbr2.CalcType = ClientBillingRecord.CalcTypes.FlatFee Then
+                                    If cbr2.CalcType = ClientBillingRecord.CalculationTypes.FlatAmount Then
                                         mailOut2 = cbr2.Amount
-                                    ElseIf cbr2.CalcType = ClientBillingRecord.CalcTypes.OneCoupon Then
+                                    ElseIf cbr2.CalcType = ClientBillingRecord.CalculationTypes.FlatPerUnit Then
                                         mailOut2 = RoundCurrency(cbr2.rounding, (cbr2.Amount / IIf(totalCouponCount2 = 0, 1, totalCouponCount2)))
-                                    ElseIf cbr2.CalcType = ClientBillingRecord.CalcTypes.SquareFeet Then
+                                    ElseIf cbr2.CalcType = ClientBillingRecord.CalculationTypes.PerSF Then
                                         mailOut2 = RoundCurrency(cbr2.rounding, sfAmount2 * xNullFunctions.iNull(vpcRow("BillableSQFT"), 0, True))
-                                    ElseIf cbr2.CalcType = ClientBillingRecord.CalcTypes.PerUnit Then
+                                    ElseIf cbr2.CalcType = ClientBillingRecord.CalculationTypes.PerUnit Then
                                         mailOut2 = RoundCurrency(cbr2.rounding, cbr2.Amount * xNullFunctions.decNull(vpcRow("BillingValue"), 0, True))
                                     ElseIf cbr2.CalcType > 0 Then
                                         mailOut2 = RoundCurrency(cbr2.rounding, Math.Round(cbr2.Amount * (xNullFunctions.decNull(vpcRow3!PercentValue, 0, True) / 100), 2))

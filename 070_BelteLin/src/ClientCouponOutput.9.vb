@@ -62,7 +62,7 @@ Partial Public Class ClientCouponOutput
                             ' payments, gets no coupon. This check only runs when ACH accounts are
                             ' excluded.
                             If mDS.Tables("ACH").Select("UnitAccountID = " & xNullFunctions.iNull(row("UnitAccountID"))).Length > 0 Then skipRow = True
-                            If Not skipRow Then skipRow = IIf(Globals.MatchWithCynoViaAccountNumbers(xNullFunctions.sNull(row("AccountNumber")), bROI.TAcctID, bROI.IsDefaultTAcctID, mCynoViaScheduledPayments), 1, 0)
+                            If Not skipRow Then skipRow = IIf(Common_Objects.Globals.MatchWithCynoViaAccountNumbers(xNullFunctions.sNull(row("AccountNumber")), bROI.TAcctID, bROI.IsDefaultTAcctID, mCynoViaScheduledPayments), 1, 0)
                         End If
 
                         If Not skipRow Then
@@ -156,20 +156,20 @@ Partial Public Class ClientCouponOutput
                             Dim dAmount As Decimal = 0
                             ''Basic, Custom, Percent, PerSF
                             If bROI.CalcType = 0 Then
-                                dAmount = Globals.RoundCurrency(bROI.Rounding, Math.Round(bROI.Amount, 2))
+                                dAmount = Common_Objects.Globals.RoundCurrency(bROI.Rounding, Math.Round(bROI.Amount, 2))
                             ElseIf bROI.CalcType = -1 Then
                                 ' The amount is split across the coupon total, with zero treated
                                 ' as 1 to avoid dividing by zero. For example, 1200 over 12
                                 ' coupons gives 100.
-                                dAmount = Globals.RoundCurrency(bROI.Rounding, Math.Round(CDec(bROI.Amount / IIf(couponTotal = 0, 1, couponTotal)), 2))
+                                dAmount = Common_Objects.Globals.RoundCurrency(bROI.Rounding, Math.Round(CDec(bROI.Amount / IIf(couponTotal = 0, 1, couponTotal)), 2))
                             ElseIf bROI.CalcType = -2 Then
-                                dAmount = Globals.RoundCurrency(bROI.Rounding, Math.Round(CDec(perSfCalcAmt * xNullFunctions.iNull(row("BillableSQFT"))), 2))
+                                dAmount = Common_Objects.Globals.RoundCurrency(bROI.Rounding, Math.Round(CDec(perSfCalcAmt * xNullFunctions.iNull(row("BillableSQFT"))), 2))
                             ElseIf bROI.CalcType = -3 Then
-                                dAmount = Globals.RoundCurrency(bROI.Rounding, Math.Round(CDec(bROI.Amount * xNullFunctions.decNull(row("BillingValue"))), 2))
+                                dAmount = Common_Objects.Globals.RoundCurrency(bROI.Rounding, Math.Round(CDec(bROI.Amount * xNullFunctions.decNull(row("BillingValue"))), 2))
                             ElseIf bROI.CalcType > 0 Then
                                 ' PercentValue is a whole percent. For example, 2000 at 25 gives
                                 ' 500.
-                                dAmount = Globals.RoundCurrency(bROI.Rounding, Math.Round(CDec(bROI.Amount * (xNullFunctions.decNull(row("PercentValue")) / 100)), 2))
+                                dAmount = Common_Objects.Globals.RoundCurrency(bROI.Rounding, Math.Round(CDec(bROI.Amount * (xNullFunctions.decNull(row("PercentValue")) / 100)), 2))
                             End If
 
                             ' The scan starts at the current record's index, since
@@ -187,13 +187,13 @@ Partial Public Class ClientCouponOutput
                                         If bROI2.CalcType = 0 Then
                                             qfundCouponAmount = bROI2.Amount
                                         ElseIf bROI2.CalcType = -1 Then
-                                            qfundCouponAmount = Globals.RoundCurrency(bROI2.Rounding, bROI2.Amount / IIf(qfclCouponTotal = 0, 1, qfclCouponTotal))
+                                            qfundCouponAmount = Common_Objects.Globals.RoundCurrency(bROI2.Rounding, bROI2.Amount / IIf(qfclCouponTotal = 0, 1, qfclCouponTotal))
                                         ElseIf bROI2.CalcType = -2 Then
-                                            qfundCouponAmount = Globals.RoundCurrency(bROI2.Rounding, qfclPerSfCalcAmount * xNullFunctions.iNull(row("BillableSQFT")))
+                                            qfundCouponAmount = Common_Objects.Globals.RoundCurrency(bROI2.Rounding, qfclPerSfCalcAmount * xNullFunctions.iNull(row("BillableSQFT")))
                                         ElseIf bROI2.CalcType = -3 Then
-                                            qfundCouponAmount = Globals.RoundCurrency(bROI2.Rounding, CDec(bROI2.Amount * xNullFunctions.decNull(row("BillingValue"))))
+                                            qfundCouponAmount = Common_Objects.Globals.RoundCurrency(bROI2.Rounding, CDec(bROI2.Amount * xNullFunctions.decNull(row("BillingValue"))))
                                         ElseIf bROI2.CalcType > 0 Then
-                                            qfundCouponAmount = Globals.RoundCurrency(bROI2.Rounding, Math.Round(CDec(bROI2.Amount * (xNullFunctions.decNull(QFClRow("PercentValue")) / 100)), 2))
+                                            qfundCouponAmount = Common_Objects.Globals.RoundCurrency(bROI2.Rounding, Math.Round(CDec(bROI2.Amount * (xNullFunctions.decNull(QFClRow("PercentValue")) / 100)), 2))
                                         End If
 
                                         QFClRow("Used") = "X"

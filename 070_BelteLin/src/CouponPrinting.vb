@@ -97,12 +97,12 @@ Public Class CouponPrinting
                             Do While BRBMonth < Date.Today
                                 BRBMonth = BRBMonth.AddMonths(3)
                             Loop
-                        Case Enums.StatementFrequencies.SemiAnnually
+                        Case Enums.StatementFrequencies.SemiAnnual
                             BRBMonth = FYStart
                             Do While BRBMonth < Date.Today
                                 BRBMonth = BRBMonth.AddMonths(6)
                             Loop
-                        Case Enums.StatementFrequencies.Annually
+                        Case Enums.StatementFrequencies.Annual
                             Dim BRAnnualStart As Date
                             BRAnnualStart = AlmeVo.xNullFunctions.dNull(dr("StartDate"), 0)
                             ' Throws if PostingDay is 0 or past that month's length; the inner
@@ -125,9 +125,9 @@ Public Class CouponPrinting
 
                     Select Case AlmeVo.xNullFunctions.iNull(dr("CalcType"), 0)
                         'this is fine it is not over the whole building.  Flat rate unaffected by # of units
-                        Case Enums.CalcTypes.Flat
+                        Case SharedObjects.ClientBillingRecord.CalculationTypes.FlatAmount
                             CalcAmount = AlmeVo.xNullFunctions.decNull(dr("Amount"), 0)
-                        Case Enums.CalcTypes.FlatPerUnit
+                        Case SharedObjects.ClientBillingRecord.CalculationTypes.FlatPerUnit
                             'find how many units are on this one
                             BillingUnitCount = 0
                             Dim BRParams As ArrayList = New ArrayList()
@@ -143,7 +143,7 @@ Public Class CouponPrinting
                             ' is 150 before rounding. A count of 0 bills the whole Amount. A
                             ' failed lookup only shows a message box and the batch goes on.
                             CalcAmount = RoundCurrency(iRound, AlmeVo.xNullFunctions.decNull(dr("Amount")) / IIf(BillingUnitCount = 0, 1, BillingUnitCount))
-                        Case Enums.CalcTypes.PerSqFt
+                        Case SharedObjects.ClientBillingRecord.CalculationTypes.PerSF
                             Dim CalcSFAmt1 As Decimal = 0
                             Dim BillingUnitCntSF As Integer = 0
                             Dim BRParams As ArrayList = New ArrayList()
@@ -159,7 +159,7 @@ Public Class CouponPrinting
                             ' is 0.50, and 0.50 × 1500 is 750.
                             CalcSFAmt1 = AlmeVo.xNullFunctions.decNull(dr("Amount")) / IIf(BillingUnitCntSF = 0, 1, BillingUnitCntSF)
                             CalcAmount = RoundCurrency(CInt(AlmeVo.xNullFunctions.iNull(dr("Rounding"), 0)), CalcSFAmt1 * AlmeVo.xNullFunctions.iNull(dr("BillableSQFT"), 0))
-                        Case Enums.CalcTypes.BillingUnits
+                        Case SharedObjects.ClientBillingRecord.CalculationTypes.PerUnit
                             ' Amount 25 × BillingValue 3.5 gives 87.50, rounded to cents before
                             ' RoundCurrency applies the record's Rounding.
                             CalcAmount = RoundCurrency(CInt(AlmeVo.xNullFunctions.iNull(dr("Rounding"), 0)), Math.Round(AlmeVo.xNullFunctions.decNull(dr("Amount")) * AlmeVo.xNullFunctions.decNull(dr("BillingValue")), 2))
@@ -167,7 +167,7 @@ Public Class CouponPrinting
                         ' percentage: Amount × PercentValue / 100, so 2000 × 5 / 100 = 100.00.
                         ' Select Case takes the first match, so the specific types must stay above
                         ' this Case. CalcType values below Flat match no Case and bill 0.
-                        Case Is > Enums.CalcTypes.Flat
+                        Case Is > SharedObjects.ClientBillingRecord.CalculationTypes.FlatAmount
                             CalcAmount = RoundCurrency(CInt(AlmeVo.xNullFunctions.iNull(dr("Rounding"), 0)), Math.Round(AlmeVo.xNullFunctions.decNull(dr("Amount")) * (AlmeVo.xNullFunctions.decNull(dr("PercentValue")) / 100), 2))
                     End Select
 
@@ -292,9 +292,9 @@ Public Class CouponPrinting
                                     BRBMonth = BRBMonth.AddMonths(1)
                                 Case 1
                                     BRBMonth = BRBMonth.AddMonths(3)
-                                Case Enums.StatementFrequencies.SemiAnnually
+                                Case Enums.StatementFrequencies.SemiAnnual
                                     BRBMonth = BRBMonth.AddMonths(6)
-                                Case Enums.StatementFrequencies.Annually
+                                Case Enums.StatementFrequencies.Annual
                                     BRBMonth = BRBMonth.AddMonths(12)
                             End Select
                         Loop
@@ -310,10 +310,10 @@ Public Class CouponPrinting
                             Case 1
                                 BREndDate = BRBMonth.AddMonths(3)
                                 BRBMonth = BRBMonth.AddMonths(-3)
-                            Case Enums.StatementFrequencies.SemiAnnually
+                            Case Enums.StatementFrequencies.SemiAnnual
                                 BREndDate = BRBMonth.AddMonths(6)
                                 BRBMonth = BRBMonth.AddMonths(-6)
-                            Case Enums.StatementFrequencies.Annually
+                            Case Enums.StatementFrequencies.Annual
                                 BREndDate = BRBMonth.AddMonths(12)
                                 BRBMonth = BRBMonth.AddMonths(-12)
                         End Select
@@ -321,9 +321,9 @@ Public Class CouponPrinting
                         CalcAmount = 0.0
 
                         Select Case xNullFunctions.iNull(dr.Item("CalcType"), 0)
-                            Case Enums.CalcTypes.Flat
+                            Case SharedObjects.ClientBillingRecord.CalculationTypes.FlatAmount
                                 CalcAmount = xNullFunctions.decNull(dr.Item("Amount"), 0)
-                            Case Enums.CalcTypes.FlatPerUnit
+                            Case SharedObjects.ClientBillingRecord.CalculationTypes.FlatPerUnit
                                 'find how many units are on this one
                                 BillingUnitCount = 0
                                 Dim BRParams As ArrayList = New ArrayList()
@@ -335,7 +335,7 @@ Public Class CouponPrinting
                                     MsgBox(erMsg, vbExclamation, AlmeVo.Globals.gBrandName)
 
                                 CalcAmount = RoundCurrency(CInt(xNullFunctions.iNull(dr.Item("Rounding"), 0)), xNullFunctions.decNull(dr.Item("Amount")) / IIf(BillingUnitCount = 0, 1, BillingUnitCount))
-                            Case Enums.CalcTypes.PerSqFt
+                            Case SharedObjects.ClientBillingRecord.CalculationTypes.PerSF
                                 Dim CalcSFAmt As Decimal = 0
                                 Dim BillingUnitCntSF As Integer = 0
                                 Dim BRParams As ArrayList = New ArrayList()
@@ -348,9 +348,9 @@ Public Class CouponPrinting
 
                                 CalcSFAmt = xNullFunctions.decNull(dr.Item("Amount")) / IIf(BillingUnitCntSF = 0, 1, BillingUnitCntSF)
                                 CalcAmount = RoundCurrency(CInt(xNullFunctions.iNull(dr.Item("Rounding"), 0)), CalcSFAmt * xNullFunctions.iNull(dr.Item("BillableSQFT"), 0))
-                            Case Enums.CalcTypes.BillingUnits
+                            Case SharedObjects.ClientBillingRecord.CalculationTypes.PerUnit
                                 CalcAmount = RoundCurrency(CInt(xNullFunctions.iNull(dr.Item("Rounding"), 0)), Math.Round(xNullFunctions.decNull(dr.Item("Amount")) * xNullFunctions.decNull(dr.Item("BillingValue")), 2))
-                            Case Is > Enums.CalcTypes.Flat
+                            Case Is > SharedObjects.ClientBillingRecord.CalculationTypes.FlatAmount
                                 CalcAmount = RoundCurrency(CInt(xNullFunctions.iNull(dr.Item("Rounding"), 0)), Math.Round(xNullFunctions.decNull(dr.Item("Amount")) * (xNullFunctions.decNull(dr.Item("PercentValue")) / 100), 2))
                         End Select
 
@@ -451,7 +451,7 @@ Public Class CouponPrinting
                 LastNextPost = DateAdd(DateInterval.Month, -1, xLastPostDate)
             Case Enums.StatementFrequencies.Quarterly
                 LastNextPost = DateAdd(DateInterval.Month, -3, xLastPostDate)
-            Case Enums.StatementFrequencies.SemiAnnually
+            Case Enums.StatementFrequencies.SemiAnnual
                 LastNextPost = DateAdd(DateInterval.Month, -6, xLastPostDate)
             Case Else
                 LastNextPost = DateAdd(DateInterval.Year, -1, xLastPostDate)
@@ -469,7 +469,7 @@ Public Class CouponPrinting
                     LastNextPost = DateAdd(DateInterval.Month, 1, LastNextPost)
                 Case Enums.StatementFrequencies.Quarterly
                     LastNextPost = DateAdd(DateInterval.Month, 3, LastNextPost)
-                Case Enums.StatementFrequencies.SemiAnnually
+                Case Enums.StatementFrequencies.SemiAnnual
                     LastNextPost = DateAdd(DateInterval.Month, 6, LastNextPost)
                 Case Else
                     LastNextPost = DateAdd(DateInterval.Year, 1, LastNextPost)

@@ -286,7 +286,7 @@ Partial Public Class LockboxValidationFile
                 Next
 
                 If bHeader Then
-                    sw.WriteLine(xNullFunctions.dblQNull("TRAILER") & " " & dblQNull(Functions.PadValueLeft(numRecords.ToString, 8)))
+                    sw.WriteLine(xNullFunctions.dblQNull("TRAILER") & " " & dblQNull(SharedObjects.Functions.PadValueLeft(numRecords.ToString, 8)))
                 End If
                 ' The writer is flushed and closed before the FileStream so that buffered lines
                 ' reach the file.

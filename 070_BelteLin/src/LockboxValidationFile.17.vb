@@ -90,7 +90,7 @@ Partial Public Class LockboxValidationFile
                     dRows = dsTransAccounts.Tables("TA").Select("ClientID = " & xNullFunctions.iNull(myDataRow("ClientID")))
                     For idx = 0 To dRows.Length - 1
                         dRow = dRows(idx)
-                        alTAcctIDs.Add(xNullFunctions.iNull(dRow("SystemTAcctID"), LogicalDefault.NullReturnsZero))
+                        alTAcctIDs.Add(xNullFunctions.iNull(dRow("SystemTAcctID"), AlmeVo.Enums.xNULLRETURNTYPE.RETURNDEFAULT))
 
                         If xNullFunctions.bNull(myDataRow("AccountNumbersRun")) Then
                             ' Run-style numbers append SystemTAcctID with no separator, e.g.
@@ -98,7 +98,7 @@ Partial Public Class LockboxValidationFile
                             ' passed through Ensure2Digits.
                             sAcctNum = xNullFunctions.sNull(myDataRow("AccountNumber")) & xNullFunctions.sNull(dRow("SystemTAcctID"))
                         Else
-                            sAcctNum = xNullFunctions.sNull(myDataRow("AccountNumber")) & IIf(bRemoveTAcctExtension, "", "-" & xNullFunctions.Ensure2Digits(CInt(xNullFunctions.iNull(dRow("TAcctID"), LogicalDefault.NullReturnsZero))))
+                            sAcctNum = xNullFunctions.sNull(myDataRow("AccountNumber")) & IIf(bRemoveTAcctExtension, "", "-" & xNullFunctions.Ensure2Digits(CInt(xNullFunctions.iNull(dRow("TAcctID"), AlmeVo.Enums.xNULLRETURNTYPE.RETURNDEFAULT))))
                         End If
                         alTAcctLockbox.Add(sAcctNum)
                     Next
@@ -112,7 +112,7 @@ Partial Public Class LockboxValidationFile
                     ' code found for the previous account does not carry over.
                     sLboxID = xNullFunctions.sNull(myDataRow("LockBoxID"))
                     'get the lockbox for the clientID, groupID, and tacctID
-                    dRows = dsValidations.Tables("PCGT").Select("SetAtGroup = 1 AND ClientID = " & xNullFunctions.iNull(myDataRow("ClientID"), LogicalDefault.NullReturnsZero) & " AND GroupID = " & xNullFunctions.iNull(myDataRow("GroupID"), LogicalDefault.NullReturnsZero) & " AND TAcctID = " & xNullFunctions.iNull(alTAcctIDs(alTAcctLockbox.IndexOf(sTAcctID)), LogicalDefault.NullReturnsZero))
+                    dRows = dsValidations.Tables("PCGT").Select("SetAtGroup = 1 AND ClientID = " & xNullFunctions.iNull(myDataRow("ClientID"), AlmeVo.Enums.xNULLRETURNTYPE.RETURNDEFAULT) & " AND GroupID = " & xNullFunctions.iNull(myDataRow("GroupID"), AlmeVo.Enums.xNULLRETURNTYPE.RETURNDEFAULT) & " AND TAcctID = " & xNullFunctions.iNull(alTAcctIDs(alTAcctLockbox.IndexOf(sTAcctID)), AlmeVo.Enums.xNULLRETURNTYPE.RETURNDEFAULT))
                     ' If several group-level rows match, the last one wins. If none match, the
                     ' client's LockBoxID is kept.
                     For idx = 0 To dRows.Length - 1

@@ -251,7 +251,7 @@ Partial Public Class LockboxValidationFile
 
         Finally
             stopWatch.Stop()
-            LoggingService.MethodTimeLogger.Log(System.Reflection.MethodBase.GetCurrentMethod(), stopWatch.ElapsedMilliseconds, workFolder)
+            LoggingService.MethodTimeLogger.Log(System.Reflection.MethodBase.GetCurrentMethod(), stopWatch.ElapsedMilliseconds, "AR.Create Validation File")
         End Try
 
 #End Region
@@ -284,7 +284,7 @@ Partial Public Class LockboxValidationFile
 
         Finally
             stopWatch.Stop()
-            LoggingService.MethodTimeLogger.Log(System.Reflection.MethodBase.GetCurrentMethod(), stopWatch.ElapsedMilliseconds, workFolder)
+            LoggingService.MethodTimeLogger.Log(System.Reflection.MethodBase.GetCurrentMethod(), stopWatch.ElapsedMilliseconds, "AR.Create Validation File")
         End Try
 
 #End Region
@@ -322,7 +322,7 @@ Partial Public Class LockboxValidationFile
 
         Finally
             stopWatch.Stop()
-            LoggingService.MethodTimeLogger.Log(System.Reflection.MethodBase.GetCurrentMethod(), stopWatch.ElapsedMilliseconds, workFolder)
+            LoggingService.MethodTimeLogger.Log(System.Reflection.MethodBase.GetCurrentMethod(), stopWatch.ElapsedMilliseconds, "AR.Create Validation File")
         End Try
 
 #End Region
@@ -359,7 +359,7 @@ Partial Public Class LockboxValidationFile
 
         Finally
             stopWatch.Stop()
-            LoggingService.MethodTimeLogger.Log(System.Reflection.MethodBase.GetCurrentMethod(), stopWatch.ElapsedMilliseconds, workFolder)
+            LoggingService.MethodTimeLogger.Log(System.Reflection.MethodBase.GetCurrentMethod(), stopWatch.ElapsedMilliseconds, "AR.Create Validation File")
         End Try
 
 #End Region
@@ -393,7 +393,7 @@ Partial Public Class LockboxValidationFile
 
         Finally
             stopWatch.Stop()
-            LoggingService.MethodTimeLogger.Log(System.Reflection.MethodBase.GetCurrentMethod(), stopWatch.ElapsedMilliseconds, workFolder)
+            LoggingService.MethodTimeLogger.Log(System.Reflection.MethodBase.GetCurrentMethod(), stopWatch.ElapsedMilliseconds, "AR.Create Validation File")
         End Try
 
 #End Region
@@ -425,7 +425,7 @@ Partial Public Class LockboxValidationFile
 
         Finally
             stopWatch.Stop()
-            LoggingService.MethodTimeLogger.Log(System.Reflection.MethodBase.GetCurrentMethod(), stopWatch.ElapsedMilliseconds, workFolder)
+            LoggingService.MethodTimeLogger.Log(System.Reflection.MethodBase.GetCurrentMethod(), stopWatch.ElapsedMilliseconds, "AR.Create Validation File")
         End Try
 
 #End Region

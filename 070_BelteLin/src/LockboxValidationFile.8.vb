@@ -29,7 +29,7 @@ Partial Public Class LockboxValidationFile
 
                 strSQLCommand = ""
                 strResult = ""
-                strSQLCommand = "SELECT MgmtCoID FROM Banks WHERE BankID = " & xNullFunctions.iNull(mBankID, xNullFunctions.Reads.Database)
+                strSQLCommand = "SELECT MgmtCoID FROM Banks WHERE BankID = " & xNullFunctions.iNull(mBankID, AlmeVo.Enums.xNULLRETURNTYPE.RETURNSQL)
                 If Not data.SelectScalarString(strSQLCommand, strResult, erMsg) Then
                     Return False
                 End If
@@ -107,7 +107,7 @@ Partial Public Class LockboxValidationFile
                         End If
 
                         Dim TargetRows() As DataRow
-                        TargetRows = dsTransAccounts.Tables("TA").Select("ClientID = " & xNullFunctions.iNull(drValidation("ClientID"), xNullFunctions.Reads.Database))
+                        TargetRows = dsTransAccounts.Tables("TA").Select("ClientID = " & xNullFunctions.iNull(drValidation("ClientID"), AlmeVo.Enums.xNULLRETURNTYPE.RETURNSQL))
                         ' One current line is written per TA row matching the client. A client
                         ' with no TA rows gets no current line, even when it has a balance.
                         For Each dr As DataRow In TargetRows

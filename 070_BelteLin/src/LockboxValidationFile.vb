@@ -65,7 +65,7 @@ Partial Public Class LockboxValidationFile
         ' Returns True once the chosen writer succeeds. Any failure returns False with the
         ' reason in erMsg. OutputPath is only read here, but SecondaryOutputPath is set for
         ' formats that write a second file, so the caller learns where it went.
-        MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "AR.Create Validation File", outputPath, SecondaryOutputPath, RemoveTacctExtension, IncludeCurrent, IncludePrior, IncludeAccount2, otOutputType, cnString, wsURL, cnType, IncludeBothOwners, bIncludeNineDigit, bIncludeTenDigit, cCustomFile, erMsg)
+        MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "AR.Create Validation File", New Object() {outputPath, SecondaryOutputPath, RemoveTacctExtension, IncludeCurrent, IncludePrior, IncludeAccount2, otOutputType, cnString, wsURL, cnType, IncludeBothOwners, bIncludeNineDigit, bIncludeTenDigit, cCustomFile, erMsg})
         'This will build the file based on the options selected by the user
         Dim sw = System.Diagnostics.Stopwatch.StartNew()
         Try
@@ -195,7 +195,7 @@ Partial Public Class LockboxValidationFile
                         End If
 
                         ''---getting Prior Owners with a balance only
-                        If mOutputType = LockboxOutputTypes.CustomLockboxFormatOutput Then
+                        If mOutputType = LockboxOutputTypes.CustomOutput Then
                             ' For the custom layout, cCustomFile must be a CustomFile.
                             ' Otherwise TryCast yields Nothing and the next line fails into
                             ' the Catch below.
@@ -247,7 +247,7 @@ Partial Public Class LockboxValidationFile
                 '--------------------------------------------------------------------------------------
 
                 Select Case mOutputType
-                    Case LockboxOutputTypes.FirstAssociations
+                    Case LockboxOutputTypes.FirstAssociationBank
                         Dim secondaryOutputTest As String
                         secondaryOutputTest = outputPath
 
@@ -261,7 +261,7 @@ Partial Public Class LockboxValidationFile
                         If Not OutputLockboxFileFirstAssociationsBankStyle(outputPath, SecondaryOutputPath, ds, dsAccount, RemoveTacctExtension, IncludePrior, IncludeCurrent, IncludeAccount2, caliber.ConnectionString, caliber.URL, caliber.ConnectionType, erMsg) Then
                             Return False
                         End If
-                    Case LockboxOutputTypes.USBank
+                    Case LockboxOutputTypes.USBankCA
                         Dim secondaryOutputTest As String
                         secondaryOutputTest = outputPath
 
@@ -281,14 +281,14 @@ Partial Public Class LockboxValidationFile
                         If Not OutputLockboxFileUSBankStyleOH(outputPath, SecondaryOutputPath, ds, dsAccount, RemoveTacctExtension, IncludePrior, IncludeCurrent, IncludeAccount2, caliber.ConnectionString, caliber.URL, caliber.ConnectionType, erMsg) Then
                             Return False
                         End If
-                    Case LockboxOutputTypes.CabStyle
+                    Case LockboxOutputTypes.CABBank
                         '-----------------------------MULTIPLE OPTION LAYOUT START--------------------------------------------------
                         If Not OutputLockboxFileCabStyleMultipleOption(outputPath, ds, dsAccount, False, IncludePrior, IncludeCurrent, caliber.ConnectionString, caliber.URL, caliber.ConnectionType, IncludeBothOwners, bIncludeNineDigit, bIncludeTenDigit, erMsg) Then
                             Return False
                         End If
                         '-----------------------------MULTIPLE OPTION LAYOUT END--------------------------------------------------
 
-                    Case LockboxOutputTypes.SilverGate
+                    Case LockboxOutputTypes.SilverGateBank
                         If Not OutputLockboxFileSilverGate(outputPath, ds, dsAccount, IncludePrior, IncludeCurrent, IncludeAccount2, caliber.ConnectionString, caliber.URL, caliber.ConnectionType, erMsg) Then
                             Return False
                         End If
@@ -300,7 +300,7 @@ Partial Public Class LockboxValidationFile
                         If Not OutputLockboxFileFISERV(outputPath, ds, dsAccount, False, IncludePrior, IncludeCurrent, IncludeAccount2, bIncludeNineDigit, bIncludeTenDigit, caliber.ConnectionString, caliber.URL, caliber.ConnectionType, erMsg) Then
                             Return False
                         End If
-                    Case LockboxOutputTypes.PacWestBank
+                    Case LockboxOutputTypes.PacWesternBank
                         If Not OutputLockboxFilePacWestBank(outputPath, ds, dsAccount, False, IncludePrior, IncludeCurrent, IncludeAccount2, caliber.ConnectionString, caliber.URL, caliber.ConnectionType, erMsg) Then
                             Return False
                         End If
@@ -311,13 +311,13 @@ Partial Public Class LockboxValidationFile
                         If Not OutputLockboxPacificPremierBank(outputPath, ds, dsAccount, IncludePrior, IncludeCurrent, IncludeAccount2, bIncludeTenDigit, bIncludeNineDigit, caliber.ConnectionString, caliber.URL, caliber.ConnectionType, erMsg) Then
                             Return False
                         End If
-                    Case LockboxOutputTypes.PacificPremierBankKLIK
+                    Case LockboxOutputTypes.PacificPremierKLIK
                         'Pacific Premier Bank Format And layout is the same as KLIK
                         'Published Date: 09/15/2023
                         If Not OutputLockboxPacificPremierBankKLIK(outputPath, ds, dsAccount, IncludePrior, IncludeCurrent, IncludeAccount2, bIncludeTenDigit, bIncludeNineDigit, caliber.ConnectionString, caliber.URL, caliber.ConnectionType, erMsg) Then
                             Return False
                         End If 'DEV-13156
-                    Case LockboxOutputTypes.PacificPremierBankAutomated
+                    Case LockboxOutputTypes.PacificPremierAutomated
                         Dim FileName As String = ""
                         ' The name is built from the bank's MgmtCoID. For example, MgmtCoID 12
                         ' gives "Validation12.txt".
@@ -327,16 +327,16 @@ Partial Public Class LockboxValidationFile
                             Return False
                         End If
 
-                    Case LockboxOutputTypes.OutputLockboxRevoPay
+                    Case LockboxOutputTypes.RevoPay
                         If Not OutputLockboxRevoPay(outputPath, ds, dsAccount, IncludePrior, IncludeCurrent, IncludeAccount2, bIncludeTenDigit, bIncludeNineDigit, caliber.ConnectionString, caliber.URL, caliber.ConnectionType, erMsg) Then
                             Return False
                         End If
 
-                    Case LockboxOutputTypes.ColoradoBB
+                    Case LockboxOutputTypes.ColoradoBusinessBank
                         If Not OutputLockboxFileColoradoBBStyle(outputPath, ds, dsAccount, RemoveTacctExtension, IncludePrior, IncludeCurrent, IncludeAccount2, caliber.ConnectionString, caliber.URL, caliber.ConnectionType, erMsg) Then
                             Return False
                         End If
-                    Case LockboxOutputTypes.AllianceBankText
+                    Case LockboxOutputTypes.AllianceBank
                         If Not OutputLockboxFileAllianceBankStyleText(outputPath, ds, dsAccount, RemoveTacctExtension, IncludePrior, IncludeCurrent, IncludeAccount2, caliber.ConnectionString, caliber.URL, caliber.ConnectionType, erMsg) Then
                             Return False
                         End If
@@ -355,7 +355,7 @@ Partial Public Class LockboxValidationFile
                         secondaryOutputTest = outputPath.Insert(outputPath.Length - 4, "STOP")
 
                         SecondaryOutputPath = secondaryOutputTest
-                        If Not OutputLockboxFileAssociationCapitalBankStyleRevised6182013(outputPath, SecondaryOutputPath, ds, dsAccount, RemoveTacctExtension, IncludePrior, IncludeCurrent, IncludeAccount2, caliber.ConnectionString, caliber.URL, caliber.ConnectionType, bIncludeNineDigit, bIncludeTenDigit, erMsg) Then
+                        If Not OutputLockboxFileAssociationBrameRoStyleRevised6182013(outputPath, SecondaryOutputPath, ds, dsAccount, RemoveTacctExtension, IncludePrior, IncludeCurrent, IncludeAccount2, caliber.ConnectionString, caliber.URL, caliber.ConnectionType, bIncludeNineDigit, bIncludeTenDigit, erMsg) Then
                             Return False
                         End If
                     Case LockboxOutputTypes.PayLease
@@ -379,7 +379,7 @@ Partial Public Class LockboxValidationFile
                             End If
                         End If
 
-                    Case LockboxOutputTypes.USBankRevised
+                    Case LockboxOutputTypes.USBankRevised2
                         Dim secondaryOutputTest As String
                         secondaryOutputTest = outputPath
 
@@ -411,7 +411,7 @@ Partial Public Class LockboxValidationFile
                         If Not OutputLockboxFileStateBankAndTrust(outputPath, ds, dsAccount, False, IncludePrior, IncludeCurrent, IncludeAccount2, caliber.ConnectionString, caliber.URL, caliber.ConnectionType, erMsg) Then
                             Return False
                         End If
-                    Case LockboxOutputTypes.CustomLockboxFormatOutput
+                    Case LockboxOutputTypes.CustomOutput
                         ' -1 stands for no signed-in user.
                         Dim userID As Integer = -1
                         If Not gUsr Is Nothing Then

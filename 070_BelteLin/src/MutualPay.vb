@@ -426,7 +426,7 @@ Public Class MutualPay
                             For Each paymentID As Integer In paymentIDs
                                 Dim pa() As OleDb.OleDbParameter
                                 pa = CType(New ArrayList() From {
-                                    BuildParam(OleDb.OleDbType.Integer, paymentID, "@PaymentID")
+                                    AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, paymentID, "@PaymentID")
                                 }.ToArray(GetType(OleDb.OleDbParameter)), OleDb.OleDbParameter())
 
                                 ' A failed update ends the whole run after this batch was
@@ -470,9 +470,9 @@ Public Class MutualPay
         'Save the cached JWT token
         Dim sp_Params() As OleDb.OleDbParameter =
                             CType(New ArrayList() From {
-                                    BuildParam(OleDb.OleDbType.VarChar, "CYRATIA", "@PartnerProvider"),
-                                    BuildParam(OleDb.OleDbType.VarChar, ENCRYPT64(token), "@Token"),
-                                    BuildParam(OleDb.OleDbType.Date, expiredate, "@ExpirationDate")
+                                    AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.VarChar, "CYRATIA", "@PartnerProvider"),
+                                    AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.VarChar, ENCRYPT64(token), "@Token"),
+                                    AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Date, expiredate, "@ExpirationDate")
                                     }.ToArray(GetType(OleDb.OleDbParameter)), OleDb.OleDbParameter())
 
         ' The token is stored through ENCRYPT64 and read back through DECRYPT64 in
@@ -497,7 +497,7 @@ Public Class MutualPay
 
         ' The token is stored and looked up under the partner provider key "CYRATIA".
         ' SaveCachedToken must use the same value, or a saved token is never found.
-        resultSet.Add(BuildParam(OleDb.OleDbType.VarChar, "CYRATIA", "@PartnerProvider"))
+        resultSet.Add(AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.VarChar, "CYRATIA", "@PartnerProvider"))
 
         Dim sp_Params() As OleDb.OleDbParameter = CType(resultSet.ToArray(GetType(OleDb.OleDbParameter)), OleDb.OleDbParameter())
 
@@ -959,7 +959,7 @@ Public Class MutualPay
                             For Each paymentID As Integer In paymentIDs
                                 Dim pa() As OleDb.OleDbParameter
                                 pa = CType(New ArrayList() From {
-                                    BuildParam(OleDb.OleDbType.Integer, paymentID, "@PaymentID")
+                                    AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, paymentID, "@PaymentID")
                                 }.ToArray(GetType(OleDb.OleDbParameter)), OleDb.OleDbParameter())
 
                                 ' A failed update ends the whole run after this batch was

@@ -355,7 +355,7 @@ nextentry:
                 Dim userID As Integer = -99
                 ' -99 stands for the user when nobody is logged in; RollBackPPFile uses the same
                 ' value.
-                If Not Globals.gUsr Is Nothing Then userID = Globals.gUsr.RefID
+                If Not SharedObjects.Globals.gUsr Is Nothing Then userID = SharedObjects.Globals.gUsr.RefID
                 prms = {BuildParam.BuildParam(OleDb.OleDbType.LongVarChar, mfullFileName, "@FileName"),
                           BuildParam.BuildParam(OleDb.OleDbType.Integer, mBankID, "@BankID"),
                           BuildParam.BuildParam(OleDb.OleDbType.Date, Date.Now, "@RunDate"),

@@ -163,7 +163,7 @@ Public Class QueuedCoupon
             Dim params() As OleDb.OleDbParameter
 
             params = LoadDBParams()
-            If Not gLocalDT.ExecuteSP("[SaveQueuedCoupon]", params, erMsg) Then Return False
+            If Not Common_Objects.Globals.DT.ExecuteSP("[SaveQueuedCoupon]", params, erMsg) Then Return False
             ' This relies on @NewID being added last in LoadDBParams.
             mID = params(params.Length - 1).Value
         Catch ex As Exception

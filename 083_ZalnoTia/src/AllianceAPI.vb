@@ -13,6 +13,8 @@ Public Class AllianceAPI
     Private ReadOnly mMgmtCoId As String
     Private ReadOnly mAuthKey As String
     Private ReadOnly mUserID As Integer
+    Private mUserName As String
+    Private mPassword As String
 
     Public Property BaseUrl As String = If(Environment.GetEnvironmentVariable("CALIBER_ALLIANCE_API_URL"), "http://localhost/alliance/")
 
@@ -20,6 +22,20 @@ Public Class AllianceAPI
         mMgmtCoId = mgmtCoId
         mAuthKey = authKey
         mUserID = userID
+    End Sub
+
+    ''' <summary>For the lockbox connection, which also signs in with the ConnectLive user name and password.</summary>
+    Public Sub New(ByVal mgmtCoId As String, ByVal authKey As String, ByVal userName As String, ByVal password As String)
+        mMgmtCoId = mgmtCoId
+        mAuthKey = authKey
+        mUserName = userName
+        mPassword = password
+    End Sub
+
+    ''' <summary>Forgets the sign-in; each call opens and closes its own connection.</summary>
+    Public Sub Dispose()
+        mUserName = Nothing
+        mPassword = Nothing
     End Sub
 
     ''' <summary>Asks the bank to stop one check; the amount goes in whole units.</summary>
@@ -54,6 +70,85 @@ Public Class AllianceAPI
         End Try
     End Function
 
+    ''' <summary>
+    ''' Fetches the statement that covers statementDate and writes it to a temp .pdf, whose path goes
+    ''' to filePath. False, with the reason in errMsg, when the bank has no statement or the call fails.
+    ''' </summary>
+    Public Function ViewBankStatement(ByVal accountNumber As Long, ByVal statementDate As Date, ByRef filePath As String, ByRef errMsg As String) As Boolean
+        Try
+            Dim request As New BankStatementsRequest With {.AccountNumber = accountNumber.ToString(), .StatementDate = statementDate.ToString("yyyy-MM-dd")}
+            Dim response As BankStatementsResponse = Post(Of BankStatementsResponse)("BankStatements", request)
+            If response Is Nothing OrElse Not response.IsSuccessful Then
+                errMsg = If(response Is Nothing, "", response.StatusMessage)
+                Return False
+            End If
+            filePath = response.View()
+            Return True
+        Catch ex As Exception
+            errMsg = ex.Message
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>Serializes a record (a lockbox line, a chargeback ...) as JSON, the form it is stored in ExtraData.</summary>
+    Public Function GetJSON(ByVal value As Object) As String
+        Return JsonConvert.SerializeObject(value)
+    End Function
+
+    ''' <summary>Returns the payments returned against the accounts between the dates; a refusal throws a ResponseException.</summary>
+    Public Function GetChargebacks(ByVal fromDate As Date, ByVal toDate As Date, ByVal accountNumbers() As Long, ByVal includeDoc As Boolean) As ChargebackResponse
+        Dim request As New ChargebackRequest With {.FromDate = fromDate, .ToDate = toDate, .AccountNumbers = accountNumbers, .IncludeDoc = includeDoc}
+        Dim response As ChargebackResponse = Post(Of ChargebackResponse)("Chargebacks", request)
+        If response IsNot Nothing AndAlso response.Errors IsNot Nothing AndAlso response.Errors.Count > 0 Then Throw New ResponseException(response.Errors)
+        Return response
+    End Function
+
+    ''' <summary>Returns the accounts' ledger and intraday lines between the dates; a refusal throws a ResponseException.</summary>
+    Public Function GetTransactions(ByVal accountNumbers As List(Of Long), ByVal fromDate As Date, ByVal toDate As Date) As List(Of AccountHistoryRecord)
+        Dim response As AccountHistoryResponse = Post(Of AccountHistoryResponse)("v2/accounts/accountHistoryWithIntraday", HistoryRequest(accountNumbers, fromDate, toDate))
+        If response IsNot Nothing AndAlso response.Errors IsNot Nothing AndAlso response.Errors.Count > 0 Then Throw New ResponseException(response.Errors)
+        Return If(response?.AccountHistory, New List(Of AccountHistoryRecord))
+    End Function
+
+    ''' <summary>
+    ''' The older account-history call. False, with the reason in errMsg, when the bank refuses or the
+    ''' call fails; history then stays as it was.
+    ''' </summary>
+    Public Function GetAccountHistoryAsOfDate(ByVal accountNumbers As List(Of Long), ByVal fromDate As Date, ByVal toDate As Date, ByRef history As List(Of AccountHistoryRecord), ByRef errMsg As String) As Boolean
+        Try
+            Dim response As AccountHistoryResponse = Post(Of AccountHistoryResponse)("json/reply/AccountHistory", HistoryRequest(accountNumbers, fromDate, toDate))
+            If response IsNot Nothing AndAlso response.Errors IsNot Nothing AndAlso response.Errors.Count > 0 Then Throw New ResponseException(response.Errors)
+            history = If(response?.AccountHistory, New List(Of AccountHistoryRecord))
+            Return True
+        Catch ex As Exception
+            errMsg = ex.Message
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Loads the management company's lockbox documents between the dates (optionally of one
+    ''' association or member) into records. False, with the reason in errMsg, when the call fails.
+    ''' </summary>
+    Public Function GetMemberLockboxTransactions(ByVal managementCompanyID As String, ByRef records As List(Of LockboxDocumentTransaction), ByRef errMsg As String, ByVal fromDate As Date, ByVal toDate As Date, ByVal associationID As String, ByVal memberID As String) As Boolean
+        Try
+            Dim request As New MemberLockboxTransactionsRequest With {.ManagementCompanyID = managementCompanyID, .FromDate = fromDate, .ToDate = toDate,
+                .AssociationID = associationID, .MemberID = memberID}
+            Dim response As MemberLockboxTransactionsResponse = Post(Of MemberLockboxTransactionsResponse)("MemberLockboxTransactions", request)
+            records = If(response?.LockboxDocumentTransactions, New List(Of LockboxDocumentTransaction))
+            Return True
+        Catch ex As Exception
+            errMsg = ex.Message
+            Return False
+        End Try
+    End Function
+
+    Private Function HistoryRequest(ByVal accountNumbers As List(Of Long), ByVal fromDate As Date, ByVal toDate As Date) As AcccountHistoryRequest
+        Dim request As New AcccountHistoryRequest With {.ManagementCompanyId = mMgmtCoId, .FromDate = fromDate, .ToDate = toDate}
+        If accountNumbers IsNot Nothing Then request.AccountNumbers.AddRange(accountNumbers)
+        Return request
+    End Function
+
     Private Shared Function ToBitmap(ByVal base64 As String) As Bitmap
         If String.IsNullOrEmpty(base64) Then Return Nothing
         Using ms As New MemoryStream(Convert.FromBase64String(base64))
@@ -69,6 +164,8 @@ Public Class AllianceAPI
             client.DefaultRequestHeaders.Add("MgmtCoId", mMgmtCoId)
             client.DefaultRequestHeaders.Add("AuthKey", mAuthKey)
             client.DefaultRequestHeaders.Add("UserID", mUserID.ToString())
+            If Not String.IsNullOrEmpty(mUserName) Then client.DefaultRequestHeaders.Add("UserName", mUserName)
+            If Not String.IsNullOrEmpty(mPassword) Then client.DefaultRequestHeaders.Add("Password", mPassword)
             Using content As New StringContent(JsonConvert.SerializeObject(body), Encoding.UTF8, "application/json")
                 Dim reply As HttpResponseMessage = client.PostAsync(BaseUrl.TrimEnd("/"c) & "/" & operation, content).Result
                 Dim text As String = reply.Content.ReadAsStringAsync().Result

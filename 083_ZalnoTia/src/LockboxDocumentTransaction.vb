@@ -44,6 +44,10 @@ Public Class LockboxDocumentTransaction
         End Set
     End Property
 
+    ''' <summary>The document this one belongs to (a coupon's check), and that document's type.</summary>
+    Public Property LinkDocumentID As Int64
+    Public Property LinkDocumentType As String = ""
+
     Public Property ManagementCompanyID As String
         Get
             Return mManagementCompanyID

@@ -196,6 +196,9 @@ Public Class BankBatch
         DataVault
         ELMENIA
         UnionBankAutoLockbox
+        ' Sources the BelteLin (070) files give batches.
+        ManualEntry
+        AR_Automator
     End Enum
 
 

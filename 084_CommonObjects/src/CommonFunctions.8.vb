@@ -411,7 +411,7 @@ Partial Public Class CommonFunctions
     End Sub
 
     'Sets the value used to determine if a bank is QUAVENO or not. This distinction is used to set the photoEx in the export file
-    Public Shared Function BankIsQUAVENO(AccountID As Integer, bCheckForNoPositivePay As Boolean) As Boolean
+    Public Shared Function BankIsQUAVENO(AccountID As Integer, Optional bCheckForNoPositivePay As Boolean = False) As Boolean
         Dim ermsg As String = ""
         ' This overload runs on the shared DT connection and discards the error text.
         Return BankIsQUAVENO(AccountID, bCheckForNoPositivePay, ermsg, DT)

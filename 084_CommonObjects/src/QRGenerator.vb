@@ -114,6 +114,27 @@ Public Class QRGenerator
     Return qrUrlTtl
   End Function
 
+  ''' <summary>
+  ''' Reads the coupon type's settings group (named after the type, as GetQrUrlTtlByFormat does):
+  ''' Item1 is whether the format prints QR links (AllowQrUrl), Item2 whether it asks for
+  ''' account-specific links (SupportSpecificUrl). Both False when the group or the setting is missing.
+  ''' </summary>
+  Public Shared Function IsFormatTypeAllowedForQrUrl(ByVal couponType As CouponTypes) As (Boolean, Boolean)
+    Dim params() As System.Data.OleDb.OleDbParameter = {BuildParam.BuildParam(System.Data.OleDb.OleDbType.VarChar, couponType.ToString(), "@GroupName", ParameterDirection.Input, 0)}
+    Dim lDs As New DataSet
+    Dim allowed As Boolean = False
+    Dim specific As Boolean = False
+    If Globals.DT.ExecuteSPFill("[LoadBulkSettingbyGroupName]", params, "CouponTypeSettings", lDs, "") Then
+      For Each row As DataRow In lDs.Tables("CouponTypeSettings").Rows
+        Select Case row("SettingName").ToString()
+          Case "AllowQrUrl" : allowed = row("SettingValue").ToString().Trim().ToLower() = "true"
+          Case "SupportSpecificUrl" : specific = row("SettingValue").ToString().Trim().ToLower() = "true"
+        End Select
+      Next
+    End If
+    Return (allowed, specific)
+  End Function
+
   Public Shared Function GetCampaignByCouponFormat(ByVal couponFormat As CouponTypes) As QrCampaigns
 
     Select Case couponFormat

@@ -645,6 +645,8 @@ Public Class Violation
         Web
         CaliberAnywhere
         CamMobile
+        ' Made by the system itself (the auto fines run, 070).
+        [System]
     End Enum
 
     ''' <summary>

@@ -12,7 +12,7 @@ Public Class frmBCReportOptions
     ''' <summary>
     ''' curVarianceType: 0 = amount, 1 = percentage, 2 = both.
     ''' </summary>
-    Public Sub New(ByVal HideDates As Boolean, curVarianceType As Integer, Optional bShowCondensedFormatting As Boolean = False, Optional isCondensedCurrencyFormattingSelected As Boolean = False)
+    Public Sub New(ByVal HideDates As Boolean, Optional curVarianceType As Integer = 0, Optional bShowCondensedFormatting As Boolean = False, Optional isCondensedCurrencyFormattingSelected As Boolean = False)
 
         InitializeComponent()
 

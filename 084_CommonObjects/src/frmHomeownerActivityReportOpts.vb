@@ -8,7 +8,7 @@ Public Class frmHomeownerActivityReportOpts
     Private bAllChecked As Boolean = True
     Private mClientID As Integer = 0
 
-    Public Sub New(iClientID As Integer, arTAccts As ArrayList, bHideDates As Boolean, bShowCostCenters As Boolean)
+    Public Sub New(iClientID As Integer, arTAccts As ArrayList, bHideDates As Boolean, Optional bShowCostCenters As Boolean = False)
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
         Icon = SharedObjects.Globals.Favicon

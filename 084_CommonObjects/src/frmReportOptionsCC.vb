@@ -17,7 +17,7 @@ Public Class frmReportOptionsCC
         End Set
     End Property
 
-    Public Sub New(ByVal showCC As Boolean, ByVal bShowDAte As Boolean, Optional ByVal bShowCountsCheckbox As Boolean = False)
+    Public Sub New(ByVal showCC As Boolean, Optional ByVal bShowDAte As Boolean = False, Optional ByVal bShowCountsCheckbox As Boolean = False)
         InitializeComponent()
 
         Me.Icon = SharedObjects.Globals.Favicon

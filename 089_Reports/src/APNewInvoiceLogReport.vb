@@ -31,7 +31,7 @@ Public Class APNewInvoiceLogReport
                    ByVal oActions As Object,
                    ByVal oGLTransactions As Object,
                    ByVal sReportTitle As String)
-        MyBase.New(New CaliberData.ConnectionParameters(sConnString, sWSURL, eConnType, iUserID), AlmeVo.Enums.ReportTypes.APNewInvoiceLogReport)
+        MyBase.New(New CaliberData.ConnectionParameters(sConnString, sWSURL, eConnType, New SharedObjects.Usr With {.RefID = iUserID}), AlmeVo.Enums.ReportTypes.APNewInvoiceLogReport)
         ' Both arguments must be DevExpress GridView instances. Any other type throws
         ' InvalidCastException here. Nothing passes the cast and only fails when the report runs,
         ' where the error comes back through erMsg.

@@ -26,7 +26,7 @@ Public Class ArchitecturalReport
     Private ReadOnly _startDate As Date?
     Private ReadOnly _endDate As Date?
     Private ReadOnly _dateFromOptions As Common_Objects.ViewerSettings.DateFromOptions
-    Private ReadOnly _sortOrder As Common_Objects.ViewerSettings.DateSortOption = Common_Objects.ViewerSettings.DateSortOption.None
+    Private ReadOnly _sortOrder As Common_Objects.ViewerSettings.DateSortOption = Common_Objects.ViewerSettings.DateSortOption.Asc
     Private mDS As DataSet
 
     Public ReadOnly Overrides Property ReportName As String
@@ -104,7 +104,7 @@ Public Class ArchitecturalReport
             Params(4) = AlmeVo.BuildParam.BuildParam(System.Data.OleDb.OleDbType.Boolean, AlmeVo.xNullFunctions.bNull(_dateOption = Common_Objects.ViewerSettings.DateOptions.All, 1, True), "@TakeAllDates", ParameterDirection.Input, 0)
             Params(5) = AlmeVo.BuildParam.BuildParam(System.Data.OleDb.OleDbType.Date, _startDate, "@StartDate", ParameterDirection.Input, 0)
             Params(6) = AlmeVo.BuildParam.BuildParam(System.Data.OleDb.OleDbType.Date, _endDate, "@EndDate", ParameterDirection.Input, 0)
-            Params(7) = AlmeVo.BuildParam.BuildParam(System.Data.OleDb.OleDbType.Boolean, AlmeVo.xNullFunctions.bNull(_dateFromOptions = Common_Objects.ViewerSettings.DateFromOptions.ProcessStart, 1, True), "@DateFromOption", ParameterDirection.Input, 0)
+            Params(7) = AlmeVo.BuildParam.BuildParam(System.Data.OleDb.OleDbType.Boolean, AlmeVo.xNullFunctions.bNull(_dateFromOptions = Common_Objects.ViewerSettings.DateFromOptions.CreatedDate, 1, True), "@DateFromOption", ParameterDirection.Input, 0)
             Params(8) = AlmeVo.BuildParam.BuildParam(System.Data.OleDb.OleDbType.Boolean, AlmeVo.xNullFunctions.bNull(_sortOrder = Common_Objects.ViewerSettings.DateSortOption.Desc, 1, True), "@Sort", ParameterDirection.Input, 0)
 
             ' The message box appears only when an exception message came back; the caller gets

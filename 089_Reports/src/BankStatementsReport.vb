@@ -230,7 +230,7 @@ Public Class BankStatementsReport
                 If statementID > 0 Then
 
                     ' The temp name ends in .pdf so the viewer treats the file as a PDF.
-                    filePath = gUnifiedUserSettingsPath & "temp\" & GetTempFileName(".pdf")
+                    filePath = Classes.UnifiedUserSettingsPath.gUnifiedUserSettingsPath & "temp\" & CommonFunctions.GetTempFileName(".pdf")
                     errMsg = ""
 
                     Dim fs As New FileStream(filePath, FileMode.Create)

@@ -33,7 +33,7 @@ Public Class CaliberWebUsageReport
     ''' </summary>
     Public Overrides Function RunHTMLReport(ByRef erMsg As String) As Boolean
 		Const MethodName As String = NameOf(RunHTMLReport)
-		LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), FeatureLogName:="Shared.Report Execution")
+		LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "Shared.Report Execution")
 		Dim sw = Stopwatch.StartNew()
 		Try
 			Try
@@ -220,7 +220,7 @@ Public Class CaliberWebUsageReport
 	Public Overrides Function RunReport(ByRef erMsg As String) As Boolean
 
 		Const MethodName = NameOf(RunReport)
-		LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), FeatureLogName:="Shared.Report Execution")
+		LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "Shared.Report Execution")
 		Dim sw = Stopwatch.StartNew()
 		Try
 			Try

@@ -240,7 +240,7 @@ Public Class LeaseExpirationReport
                     ' BilledAmount is replaced by each item in turn. It is never accumulated.
                     BilledAmount = xNullFunctions.iNull(drSub.Item("Amount"), 0)
 
-                    If CalcType = AlmeVo.Enums.CalculationType.PerSQFT Then
+                    If CalcType = AlmeVo.Enums.BillingRecordCalcTypes.SQFT Then
                         ' The cost per square foot is cached per billing record. The Amount passed
                         ' on the first lookup fixes the rate, and every later unit on the same
                         ' billing record reuses it even if its own Amount differs.
@@ -250,19 +250,19 @@ Public Class LeaseExpirationReport
                     Dim sum As Integer = 0
                     Dim aRate As Decimal = BilledAmount
                     Select Case CalcType
-                        Case Enums.CalculationType.Flat
+                        Case Enums.BillingRecordCalcTypes.Fixed
                             ' flat amount is billed as is
-                        Case Enums.CalculationType.PerBillingRecord
+                        Case Enums.BillingRecordCalcTypes.EvenDist
                             ' The billed amount is split evenly over every Tables(1) row with the
                             ' same billing record, across the whole data set and not just this
                             ' cost center. Example: 900 over 4 rows gives 225.00.
                             aRate = Math.Round(BilledAmount / mDS.Tables(1).Select("BillingRecordID = " & xNullFunctions.iNull(iBillingRecordID, 1, True)).Length, 2)
-                        Case Enums.CalculationType.PerSQFT
+                        Case Enums.BillingRecordCalcTypes.SQFT
                             ' The cost per square foot times the unit's BillableSQFT, rounded to
                             ' cents. Example: 0.50 x 1200 sq ft gives 600.00.
                             aRate = Math.Round(CDec(SQFTRate * xNullFunctions.iNull(dr.Item("BillableSQFT"), 0)), 2)
                             sum += xNullFunctions.iNull(dr.Item("BillableSQFT"), 0)
-                        Case Enums.CalculationType.Percentage
+                        Case Enums.BillingRecordCalcTypes.BillingValue
                             ' BillingValue is used as a multiplier exactly as stored, with no
                             ' division by 100. Example: 1000 x 0.05 gives 50.00.
                             aRate = Math.Round(CDec(BilledAmount * xNullFunctions.decNull(dr.Item("BillingValue"))), 2)
@@ -617,21 +617,21 @@ Public Class LeaseExpirationReport
 
                         BilledAmount = xNullFunctions.iNull(drSub.Item("Amount"), 0)
 
-                        If CalcType = AlmeVo.Enums.CalculationType.PerSQFT Then
+                        If CalcType = AlmeVo.Enums.BillingRecordCalcTypes.SQFT Then
                             SQFTRate = GetBillingRecordSQFTObject(iBillingRecordID, BilledAmount).CostPerSQFT
                         End If
 
                         Dim sum As Integer = 0
                         Dim aRate As Decimal = BilledAmount
                         Select Case CalcType
-                            Case Enums.CalculationType.Flat
+                            Case Enums.BillingRecordCalcTypes.Fixed
                                 ' flat amount is billed as is
-                            Case Enums.CalculationType.PerBillingRecord
+                            Case Enums.BillingRecordCalcTypes.EvenDist
                                 aRate = Math.Round(BilledAmount / mDS.Tables(1).Select("BillingRecordID = " & xNullFunctions.iNull(iBillingRecordID, 1, True)).Length, 2)
-                            Case Enums.CalculationType.PerSQFT
+                            Case Enums.BillingRecordCalcTypes.SQFT
                                 aRate = Math.Round(CDec(SQFTRate * xNullFunctions.iNull(dr.Item("BillableSQFT"), 0)), 2)
                                 sum += xNullFunctions.iNull(dr.Item("BillableSQFT"), 0)
-                            Case Enums.CalculationType.Percentage
+                            Case Enums.BillingRecordCalcTypes.BillingValue
                                 aRate = Math.Round(CDec(BilledAmount * xNullFunctions.decNull(dr.Item("BillingValue"))), 2)
                             Case Else
                                 If CalcType > 0 Then

@@ -138,7 +138,7 @@ Public Class MaintenanceReport
             mDS = New DataSet
             Dim SQL As String = String.Empty
             ' Arguments are positional and must stay in the order the procedure declares.
-            ' DateOption and DateFromOption go in only as flags for All and StartDate, and the
+            ' DateOption and DateFromOption go in only as flags for All and CreatedDate, and the
             ' sort order is appended as the enum's numeric value. gUsr.RefID is always sent along
             ' with the filters.
             Dim SelectCmd As String = "EXEC MaintenanceReport " & xNullFunctions.iNull(Me._refType, 1, True) & ", " & xNullFunctions.iNull(Me._refId, 1, True) & ", " &
@@ -150,7 +150,7 @@ Public Class MaintenanceReport
                 xNullFunctions.bNull(Me._DateOption = Common_Objects.ViewerSettings.DateOptions.All, 1, True) & ", " & xNullFunctions.dNull(Me._dateStart, 1, False) & ", " &
                 xNullFunctions.dNull(xNullFunctions.dNull(Me._dateEnd, 0, True), 1, False) & ", " & xNullFunctions.iNull(Me._inspectorId, 1, True) & ", " & xNullFunctions.iNull(Me._categoryId, 1, True) & ", " &
                 xNullFunctions.iNull(Me._itemId, 1, True) & ", " & xNullFunctions.iNull(xNullFunctions.iNull(Me._vendorId, 0, True), 1, True) & ", " & xNullFunctions.iNull(Me._Invoiced, 1, True) & ", " &
-                xNullFunctions.iNull(Me._assignedTo, 1, True) & ", " & xNullFunctions.bNull(Me._DateFromOption = Common_Objects.ViewerSettings.DateFromOptions.StartDate, 1, True) & ", " &
+                xNullFunctions.iNull(Me._assignedTo, 1, True) & ", " & xNullFunctions.bNull(Me._DateFromOption = Common_Objects.ViewerSettings.DateFromOptions.CreatedDate, 1, True) & ", " &
                 xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True) & ", " & xNullFunctions.bNull(Me._ShowInactiveClients, 1, True) & ", " & Me._sortOrder
             ' Only a failure that returns a non-empty message shows the box and stops; the message
             ' goes to the user and erMsg is left unchanged.
@@ -324,7 +324,7 @@ Public Class MaintenanceReport
                 ' setup date field for detail section
                 If Me._DateOption = Common_Objects.ViewerSettings.DateOptions.All Then
                     sDate = "All"
-                ElseIf Me._DateOption = Common_Objects.ViewerSettings.DateOptions.StartingFrom Then
+                ElseIf Me._DateOption = Common_Objects.ViewerSettings.DateOptions.Since Then
                     sDate = "Since " & Me._dateStart?.ToShortDateString
                 Else
                     ' An end date at or before the value dNull gives for Nothing counts as no end

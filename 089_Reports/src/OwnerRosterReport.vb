@@ -157,7 +157,7 @@ Public Class OwnerRosterReport
 
         Try
             Dim sSQL As String = ""
-            sSQL = "EXEC [RPT_GetOwnerRosterReportData] " & AlmeVo.xNullFunctions.iNull(ClientID, throwErrorIfNull:=True) & "," & AlmeVo.xNullFunctions.dNull(mReportEndDate, throwErrorIfNull:=True)
+            sSQL = "EXEC [RPT_GetOwnerRosterReportData] " & AlmeVo.xNullFunctions.iNull(ClientID) & "," & AlmeVo.xNullFunctions.dNull(mReportEndDate)
 
             mDS = New DataSet
             ' The table names "OR" and "VEH" are the names RunHTMLReport reads back. Renaming
@@ -168,7 +168,7 @@ Public Class OwnerRosterReport
 
             ' Vehicle data is requested for the whole client, without the end date. Filtering to
             ' each unit happens while the rows are built.
-            sSQL = "EXEC GetVehicleReportData " & AlmeVo.xNullFunctions.iNull(ClientID, throwErrorIfNull:=True)
+            sSQL = "EXEC GetVehicleReportData " & AlmeVo.xNullFunctions.iNull(ClientID)
             If Not Globals.DT.SelectFill(sSQL, "VEH", mDS, erMsg) Then
                 Return False
             End If
@@ -409,7 +409,7 @@ Public Class OwnerRosterReport
                     Dim arrOwnerPhones As New ArrayList
                     Dim bOwnerIsRenter As Boolean = False
                     'get just the records for the unit
-                    For Each ru As DataRow In mDS.Tables("OR").Select("UnitID = " & AlmeVo.xNullFunctions.iNull(iUnitID, throwErrorIfNull:=True))
+                    For Each ru As DataRow In mDS.Tables("OR").Select("UnitID = " & AlmeVo.xNullFunctions.iNull(iUnitID))
                         ' The flag is never cleared within a unit. Once one row has IsRenter set,
                         ' the renter block can be taken from that row or any later row, but never
                         ' from an earlier one.
@@ -510,7 +510,7 @@ Public Class OwnerRosterReport
                     sAllPhones &= "</table>"
 
                     'vehicle info
-                    For Each dr As DataRow In mDS.Tables("VEH").Select("UnitID = " & AlmeVo.xNullFunctions.iNull(iUnitID, throwErrorIfNull:=True))
+                    For Each dr As DataRow In mDS.Tables("VEH").Select("UnitID = " & AlmeVo.xNullFunctions.iNull(iUnitID))
                         ' A parking space of "0" is treated the same as no space.
                         If AlmeVo.xNullFunctions.sNull(dr("ParkingSpace")) <> "" And AlmeVo.xNullFunctions.sNull(dr("ParkingSpace")) <> "0" Then
                             sAllParkingSach &= "<tr><td>Space: " & System.Net.WebUtility.HtmlEncode(AlmeVo.xNullFunctions.sNull(dr("ParkingSpace"))) & "</td></tr>"

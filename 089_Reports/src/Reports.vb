@@ -375,7 +375,6 @@ Public Class FineReport
                             sb.Append("</tr>")
                             sb.Append("</td></tr></table>")
                             sb.Append("</table>" & vbCrLf)
-                            mHTML.Append("<")
                             sb.Append("<table width = ""100%"" border = ""0"">")
                             sb.Append(vbCrLf)
                             sb.Append("<tr><td><table width=""100%"" class=""bodyStyle"" cellspacing=""0"" cellpadding=""0"" border=""0"">")

@@ -80,7 +80,7 @@ Inherits ReportBase
     ''' left in mHTML. On any exception, the message goes to erMsg and the function returns False.
     ''' </summary>
     Public Overrides Function RunHTMLReport(ByRef erMsg As String) As Boolean
-        Using luTimeLogger = LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), LoggingService.SharedReportLogCategory)
+        Using luTimeLogger = LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), LoggingService.MethodTimeLogger.cSharedReportGroup)
             Try
 
                 Dim sb As StringBuilder = New StringBuilder("<!DOCTYPE html PUBLIC ""-//W3C//DTD XHTML 1.0 Transitional//EN"" ""http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd"">")
@@ -319,7 +319,7 @@ Inherits ReportBase
 
     Public Overrides Function RunReport(ByRef erMsg As String) As Boolean
 
-        Using luTimeLogger = LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), LoggingService.SharedReportLogCategory)
+        Using luTimeLogger = LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), LoggingService.MethodTimeLogger.cSharedReportGroup)
             Try
 
                 mDS = New DataSet

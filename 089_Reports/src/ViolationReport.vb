@@ -138,7 +138,7 @@ Public Class ViolationReport
                       xNullFunctions.bNull(_statusMonitored, 1) & ", " &
                       xNullFunctions.bNull(_statusClosed, 1) & ", " &
                       xNullFunctions.bNull(_statusByPassed, 1) & ", " &
-                      xNullFunctions.bNull(_dateOption = DateOptions.ViolationDate, 1) & ", " &
+                      xNullFunctions.bNull(_dateOption = DateOptions.All, 1) & ", " &
                       xNullFunctions.dNull(_dateStart, 1, False) & ", " &
                       xNullFunctions.dNull(xNullFunctions.dNull(_dateEnd), 1, False) & ", " &
                       xNullFunctions.iNull(_inspectorId, 1) & ", " &

@@ -364,9 +364,9 @@ Partial Public Class frmManageReportGroups
         For Each rgObj As ReportGroup In Me.cmbGroups.Items
             If rgObj.PostToWeb Then
                 For Each child As ChildReportGroup In rgObj.ChildReports
-                    ' Types are compared by their string form, so reportExceptions must hold the
-                    ' type numbers as text.
-                    If reportExceptions.Contains(child.ReportType.ToString) Then
+                    ' Types are compared by their string form, so ReportExceptions holds the
+                    ' type names as text.
+                    If CommonFunctions.ReportExceptions.Contains(child.ReportType.ToString) Then
                         MsgBox("The report group '" & rgObj.ReportGroupName & "' cannot be posted to the web because it contains a report (" & child.Text & ") that is unauthorized for web access. Please remove this report from the report group or uncheck the 'Post to Web' option.", MsgBoxStyle.Exclamation, "Validation Error")
                         Me.cmbGroups.SelectedItem = rgObj
                         Return True

@@ -1518,7 +1518,7 @@ Partial Public Class frmManageReportGroups
                         maintenanceOptions.StatusServiceRequests = CBool(FindReportParam(r.ReportParams, ReportParam.ParamTypes.StatusServiceRequests, False))
                         maintenanceOptions.StatusClosed = CBool(FindReportParam(r.ReportParams, ReportParam.ParamTypes.StatusClosedIssues, False))
                     End If
-                    maintenanceOptions.DateFromOption = CInt(FindReportParam(r.ReportParams, ReportParam.ParamTypes.DateFromOption, Common_Objects.ViewerSettings.DateFromOptions.DateReported))
+                    maintenanceOptions.DateFromOption = CInt(FindReportParam(r.ReportParams, ReportParam.ParamTypes.DateFromOption, Common_Objects.ViewerSettings.DateFromOptions.CreatedDate))
                     maintenanceOptions.StatusAwaitingPrinting = CBool(FindReportParam(r.ReportParams, ReportParam.ParamTypes.StatusAwaitingPrinting, False))
                     maintenanceOptions.StatusBypassed = CBool(FindReportParam(r.ReportParams, ReportParam.ParamTypes.StatusBypassed, False))
                     maintenanceOptions.ShowNonBoardOK = CBool(FindReportParam(r.ReportParams, ReportParam.ParamTypes.ShowNonBoardOK, False))
@@ -1535,7 +1535,7 @@ Partial Public Class frmManageReportGroups
                     maintenanceOptions.AssignedToValue = CInt(FindReportParam(r.ReportParams, ReportParam.ParamTypes.AssignedToValue, 0))
                     maintenanceOptions.InvoicedValue = CInt(FindReportParam(r.ReportParams, ReportParam.ParamTypes.InvoicedValue, 0))
                     maintenanceOptions.IgnoreReportGroupDateRange = CBool(FindReportParam(r.ReportParams, ReportParam.ParamTypes.AllDates, False))
-                    maintenanceOptions.SortOrder = CInt(FindReportParam(r.ReportParams, ReportParam.ParamTypes.SortOrder, Common_Objects.ViewerSettings.DateSortOption.Descending))
+                    maintenanceOptions.SortOrder = CInt(FindReportParam(r.ReportParams, ReportParam.ParamTypes.SortOrder, Common_Objects.ViewerSettings.DateSortOption.Desc))
                     If maintenanceOptions.ShowDialog = DialogResult.Cancel Then Exit Sub
 
                     ' Every option is written on each save, whatever StatusAll holds, so the next
@@ -1769,11 +1769,11 @@ Partial Public Class frmManageReportGroups
                     If Not r.SaveReportParams(mClientID, sError) Then MsgBox(sError, MsgBoxStyle.Exclamation, AlmeVo.gBrandName)
                 Case Enums.ReportTypes.BoardPacketReport
                     Dim options As New Common_Objects.frmBoardPacketReportOptions(False)
-                    ' All three date-from options are given ReportedOrViolationDate as the
+                    ' All three date-from options are given CreatedDate as the
                     ' fallback value.
-                    options.MaintenanceDateFromOption = CInt(FindReportParam(r.ReportParams, ReportParam.ParamTypes.BoardPacketMaintenanceDateFromOption, Common_Objects.ViewerSettings.DateFromOptions.ReportedOrViolationDate))
-                    options.ViolationsDateFromOption = CInt(FindReportParam(r.ReportParams, ReportParam.ParamTypes.BoardPacketViolationDateFromOption, Common_Objects.ViewerSettings.DateFromOptions.ReportedOrViolationDate))
-                    options.ArchitecturalDateFromOption = CInt(FindReportParam(r.ReportParams, ReportParam.ParamTypes.BoardPacketArchitecturalDateFromOption, Common_Objects.ViewerSettings.DateFromOptions.ReportedOrViolationDate))
+                    options.MaintenanceDateFromOption = CInt(FindReportParam(r.ReportParams, ReportParam.ParamTypes.BoardPacketMaintenanceDateFromOption, Common_Objects.ViewerSettings.DateFromOptions.CreatedDate))
+                    options.ViolationsDateFromOption = CInt(FindReportParam(r.ReportParams, ReportParam.ParamTypes.BoardPacketViolationDateFromOption, Common_Objects.ViewerSettings.DateFromOptions.CreatedDate))
+                    options.ArchitecturalDateFromOption = CInt(FindReportParam(r.ReportParams, ReportParam.ParamTypes.BoardPacketArchitecturalDateFromOption, Common_Objects.ViewerSettings.DateFromOptions.CreatedDate))
                     ' The dialog is shown with this form as owner.
                     If options.ShowDialog(Me) = DialogResult.Cancel Then Exit Sub
                     r.ReportParams.Clear()

@@ -31,8 +31,8 @@ Partial Public Class frmManageReportGroups
             frmVRO.ClosedViolations = FindReportParam(rg.ReportParams, ReportParam.ParamTypes.VPCloseViolations, False)
         End If
 
-        ' Defaults to NothingSelected when no date selection param is saved.
-        frmVRO.DateSelectionParameters = FindReportParam(rg.ReportParams, ReportParam.ParamTypes.VPDateSelectionParameters, Common_Objects.ViewerSettings.DateFromOptions.NothingSelected)
+        ' Defaults to LastStatusDate, the form's own default, when no date selection param is saved.
+        frmVRO.DateSelectionParameters = FindReportParam(rg.ReportParams, ReportParam.ParamTypes.VPDateSelectionParameters, Common_Objects.ViewerSettings.DateFromOptions.LastStatusDate)
         frmVRO.AwaitingPrinting = FindReportParam(rg.ReportParams, ReportParam.ParamTypes.VPAwaitingPrinting, False)
 
         frmVRO.ShowOnlyViolationEtc = FindReportParam(rg.ReportParams, ReportParam.ParamTypes.VPShowOnlyVIolationEtc, False)
@@ -48,8 +48,8 @@ Partial Public Class frmManageReportGroups
         frmVRO.ShowRequiredAction = FindReportParam(rg.ReportParams, ReportParam.ParamTypes.VPShowRequiredAction, False)
         ' The shared AllDates param is read as IgnoreReportGroupDateRange.
         frmVRO.IgnoreReportGroupDateRange = FindReportParam(rg.ReportParams, ReportParam.ParamTypes.AllDates, False)
-        ' Sort order defaults to DueDate when not saved.
-        frmVRO.SortOrder = FindReportParam(rg.ReportParams, ReportParam.ParamTypes.SortOrder, ViewerSettings.DateSortOption.DueDate)
+        ' Sort order defaults to Ascending, the form's own default, when not saved.
+        frmVRO.SortOrder = FindReportParam(rg.ReportParams, ReportParam.ParamTypes.SortOrder, ViewerSettings.DateSortOption.Asc)
 
     End Function
 
@@ -69,12 +69,12 @@ Partial Public Class frmManageReportGroups
         frmARO.PrimarySatuses = Common_Objects.CommonFunctions.StringToIntList(FindReportParam(rg.ReportParams, ReportParam.ParamTypes.ARPPrimarySatuses, ""))
         frmARO.RequestTypes = Common_Objects.CommonFunctions.StringToIntList(FindReportParam(rg.ReportParams, ReportParam.ParamTypes.ARPRequestTypes, ""))
         frmARO.Stages = Common_Objects.CommonFunctions.StringToIntList(FindReportParam(rg.ReportParams, ReportParam.ParamTypes.ARPStages, ""))
-        ' The default here is DateRecdStart, unlike the violation options, which default to
-        ' NothingSelected.
-        frmARO.DateFromOption = FindReportParam(rg.ReportParams, ReportParam.ParamTypes.DateFromOption, Common_Objects.ViewerSettings.DateFromOptions.DateRecdStart)
+        ' The default here is CreatedDate (start date), unlike the violation options, which default to
+        ' LastStatusDate.
+        frmARO.DateFromOption = FindReportParam(rg.ReportParams, ReportParam.ParamTypes.DateFromOption, Common_Objects.ViewerSettings.DateFromOptions.CreatedDate)
         frmARO.IgnoreReportGroupDateRange = FindReportParam(rg.ReportParams, ReportParam.ParamTypes.AllDates, False)
-        ' Sort order defaults to DueDate, the same as the violation options.
-        frmARO.SortOrder = FindReportParam(rg.ReportParams, ReportParam.ParamTypes.SortOrder, ViewerSettings.DateSortOption.DueDate)
+        ' Sort order defaults to Ascending, the same as the violation options.
+        frmARO.SortOrder = FindReportParam(rg.ReportParams, ReportParam.ParamTypes.SortOrder, ViewerSettings.DateSortOption.Asc)
 
     End Function
 

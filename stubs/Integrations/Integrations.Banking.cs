@@ -78,6 +78,20 @@ namespace Integrations.Banking
         public DateTime BatchDate { get; set; }
         public int BankId { get; set; }
         public ReadOnlyCollection<LockboxRecord> LockboxTransactions => _lockboxRecords.AsReadOnly();
+        /// <summary>The stored batch row's ID, set from SaveBankBatch's @NewID.</summary>
+        public int Id { get; set; }
+        public int BankBatchId { get; set; }
+        public bool Success { get; set; }
+        public int AttributeDataCount { get; set; }
+        public int TransactionCount { get; set; }
+        public int LockboxCheckCount { get; set; }
+        public int CheckCount { get; set; }
+        public int PaymentCount { get; set; }
+        public int StatementCount { get; set; }
+        public bool LockboxSuccess { get; set; }
+        public bool TransactionSuccess { get; set; }
+        public bool StatementAlertSent { get; set; }
+        public int Source { get; set; }
 
         public void AddLockboxRecords(IEnumerable<LockboxRecord> lockboxRecords)
         {

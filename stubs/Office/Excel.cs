@@ -20,7 +20,8 @@ namespace Microsoft.Office.Interop.Excel
     public enum XlFileFormat
     {
         xlExcel9795 = 43,
-        xlOpenXMLWorkbook = 51
+        xlOpenXMLWorkbook = 51,
+        xlExcel8 = 56
     }
 
     [System.Runtime.InteropServices.ProgId("Excel.Application")]
@@ -82,7 +83,8 @@ namespace Microsoft.Office.Interop.Excel
     public class Sheets
     {
         private readonly List<Worksheet> sheets = new List<Worksheet>();
-        internal Sheets(params Worksheet[] items) { sheets.AddRange(items); }
+        internal Sheets(params Worksheet[] items) { sheets.AddRange(items); foreach (var ws in items) ws.Owner = this; }
+        internal void Remove(Worksheet ws) => sheets.Remove(ws);
         /// <summary>One-based, as in Excel.</summary>
         public Worksheet this[object index] => sheets[Convert.ToInt32(index) - 1];
         internal IEnumerable<Worksheet> All => sheets;
@@ -90,7 +92,7 @@ namespace Microsoft.Office.Interop.Excel
         /// <summary>A new empty sheet, put before the first one as Excel puts it before the active sheet.</summary>
         public object Add(object Before = null, object After = null, object Count = null, object Type = null)
         {
-            var ws = new Worksheet(null) { Name = "Sheet" + (sheets.Count + 1) };
+            var ws = new Worksheet(null) { Name = "Sheet" + (sheets.Count + 1), Owner = this };
             sheets.Insert(0, ws);
             return ws;
         }
@@ -104,6 +106,9 @@ namespace Microsoft.Office.Interop.Excel
         internal Worksheet(string text) { this.text = text; UsedRange = new Range(); }
         public Range UsedRange { get; }
         public string Name { get; set; } = "";
+        internal Sheets Owner { get; set; }
+        /// <summary>Takes the sheet out of its workbook.</summary>
+        public void Delete() => Owner?.Remove(this);
 
         /// <summary>The cell at a one-based row and column.</summary>
         public Range Cells(object RowIndex, object ColumnIndex)

@@ -129,7 +129,7 @@ Public Class Record6
             sb.Append(SharedObjects.Functions.PadValue(mIndividualNameField, 22))
             ' In the entry-detail group these two characters hold S for one-time entries or R for
             ' the others. Other groups keep the discretionary data, blank by default.
-            If r5Group = AlmeVo.Enums.ACHRecordGroup.EntryDetail Then
+            If r5Group = AlmeVo.Enums.ACHRecordGroup.WEB Then
                 sb.Append(SharedObjects.Functions.PadValue(IIf(oneTimeEntries, "S", "R"), 2)) ' control data
             Else
                 sb.Append(SharedObjects.Functions.PadValue(mDiscDataField, 2))

@@ -188,7 +188,7 @@ Namespace ACHClassesCAN
                 stringValue.Append(Functions.PadValue(mIndividualNameField, 22))
                 ' For the individual group, the 2-character discretionary field carries "S" for
                 ' one-time entries and "R" otherwise, in place of mDiscDataField.
-                If r5Group = ACHRecordGroup.eIndividual Then
+                If r5Group = ACHRecordGroup.WEB Then
                     stringValue.Append(Functions.PadValue(CStr(IIf(oneTimeEntries = True, "S", "R")), 2))
                 Else
                     stringValue.Append(Functions.PadValue(mDiscDataField, 2))

@@ -105,11 +105,11 @@ Namespace ACHClassesCAN
                 ' 10-character origin is written as is. A longer one goes through PadValueLeft
                 ' with width 10.
                 If R1ImmediateOriginField.Length <= 9 Then
-                    s.Append(" " & Functions.PadValueLeft(R1ImmediateOriginField, 9))
+                    s.Append(" " & SharedObjects.Functions.PadValueLeft(R1ImmediateOriginField, 9))
                 ElseIf R1ImmediateOriginField.Length = 10 Then
                     s.Append(R1ImmediateOriginField)
                 Else
-                    s.Append(Functions.PadValueLeft(R1ImmediateOriginField, 10))
+                    s.Append(SharedObjects.Functions.PadValueLeft(R1ImmediateOriginField, 10))
                 End If
 
                 ' The creation date and time come from the parameters and are passed on to every
@@ -121,9 +121,9 @@ Namespace ACHClassesCAN
                 s.Append(mr1RecordSize)
                 s.Append(mr1BlockingFactorField)
                 s.Append(mr1FormatCodeField)
-                s.Append(Functions.PadValue(mr1ImmedDestName, 23))
-                s.Append(Functions.PadValue(mr1ImmedOrigName, 23))
-                s.Append(Functions.PadValue(mr1ReferenceCode, 8))
+                s.Append(SharedObjects.Functions.PadValue(mr1ImmedDestName, 23))
+                s.Append(SharedObjects.Functions.PadValue(mr1ImmedOrigName, 23))
+                s.Append(SharedObjects.Functions.PadValue(mr1ReferenceCode, 8))
                 totalLineCount += 1
                 nachaSB.AppendLine(s.ToString())
                 For Each rec As Record5 In Record5s
@@ -314,19 +314,19 @@ Namespace ACHClassesCAN
                     Dim s As New StringBuilder()
                     s.Append("5")
                     s.Append(mr5ServiceClassCodeField)
-                    s.Append(Functions.PadValue(mr5CompanyNameField, 16))
-                    s.Append(Functions.PadValue(mr5CompanyDiscretionaryDataField, 20))
-                    s.Append(Functions.PadValue(mr5CompanyIDField1, 10))
+                    s.Append(SharedObjects.Functions.PadValue(mr5CompanyNameField, 16))
+                    s.Append(SharedObjects.Functions.PadValue(mr5CompanyDiscretionaryDataField, 20))
+                    s.Append(SharedObjects.Functions.PadValue(mr5CompanyIDField1, 10))
                     s.Append(mr5StandardEntryClassCodeField)
-                    s.Append(Functions.PadValue(mr5CompanyDescriptionField, 10))
+                    s.Append(SharedObjects.Functions.PadValue(mr5CompanyDescriptionField, 10))
                     ' The batch header reuses the file creation date passed in from the header.
                     s.Append(FileCreationDate)
                     s.Append(mr5EffectiveEntryDateField)
                     ' The settlement date position is always written as three blanks.
                     s.Append("   ")
                     s.Append(mr5OriginatorStatusCodeField)
-                    s.Append(Functions.PadValue(mr5OrginatingDFIIDField, 8))
-                    s.Append(Functions.PadValueLeft(CStr(BatchNum), 7))
+                    s.Append(SharedObjects.Functions.PadValue(mr5OrginatingDFIIDField, 8))
+                    s.Append(SharedObjects.Functions.PadValueLeft(CStr(BatchNum), 7))
                     totalLineCount += 1
                     nachaSB.AppendLine(s.ToString())
 
@@ -378,17 +378,17 @@ Namespace ACHClassesCAN
                     s2.Append(mr5ServiceClassCodeField)
                     ' The entry count is the number of items in Record6s, the same set that was
                     ' summed above.
-                    s2.Append(Functions.PadValueLeft(CStr(Me.Record6s.Count), 6))
-                    s2.Append(Functions.PadValueLeft(BatchEntryRoutingNumber, 10))
+                    s2.Append(SharedObjects.Functions.PadValueLeft(CStr(Me.Record6s.Count), 6))
+                    s2.Append(SharedObjects.Functions.PadValueLeft(BatchEntryRoutingNumber, 10))
 
-                    s2.Append(Functions.PadValueMoney(BatchDebitAmountTotal, 12))
-                    s2.Append(Functions.PadValueMoney(BatchCreditAmountTotal, 12))
-                    s2.Append(Functions.PadValue(mr5CompanyIDField1, 10))
+                    s2.Append(SharedObjects.Functions.PadValueMoney(BatchDebitAmountTotal, 12))
+                    s2.Append(SharedObjects.Functions.PadValueMoney(BatchCreditAmountTotal, 12))
+                    s2.Append(SharedObjects.Functions.PadValue(mr5CompanyIDField1, 10))
                     ' These are blank reserved positions of 19 and 6 characters.
-                    s2.Append(Functions.PadValue("", 19))
-                    s2.Append(Functions.PadValue("", 6))
-                    s2.Append(Functions.PadValue(mr5OrginatingDFIIDField, 8))
-                    s2.Append(Functions.PadValueLeft(CStr(BatchNum), 7))
+                    s2.Append(SharedObjects.Functions.PadValue("", 19))
+                    s2.Append(SharedObjects.Functions.PadValue("", 6))
+                    s2.Append(SharedObjects.Functions.PadValue(mr5OrginatingDFIIDField, 8))
+                    s2.Append(SharedObjects.Functions.PadValueLeft(CStr(BatchNum), 7))
                     nachaSB.AppendLine(s2.ToString())
                     totalLineCount += 1
                     ' BatchNum is advanced only after the control record is written, so the header

@@ -189,7 +189,7 @@ Partial Public Class Data
     ''' Runs sql and merges its result tables into ds, creating any tables that are missing.
     ''' Existing rows are kept, so the caller owns clearing ds between calls.
     ''' </summary>
-    Public Function SelectFill(SQL As String, TableName As String, ByRef ds As DataSet, ByRef erMsg As String) As Boolean
+    Public Function SelectFill(SQL As String, TableName As String, ByRef ds As DataSet, Optional ByRef erMsg As String = "") As Boolean
         LoggingService.MethodTimeLogger.Enter(MethodInfo.GetCurrentMethod(), "Data.Query", New Object() {SQL, TableName, ds, erMsg}, False)
         Dim methodTimer As Stopwatch = Stopwatch.StartNew()
         Try

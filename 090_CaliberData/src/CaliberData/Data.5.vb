@@ -22,7 +22,7 @@ Partial Public Class Data
     ''' scal. It returns True on success and False on a caught failure, with erMsg set in most
     ''' failure cases.
     ''' </summary>
-    Public Function SelectScalarInteger(sql As String, ByRef scal As Long, ByRef erMsg As String) As Boolean
+    Public Function SelectScalarInteger(sql As String, ByRef scal As Long, Optional ByRef erMsg As String = "") As Boolean
         Dim timedMethod As MethodBase = MethodBase.GetCurrentMethod()
         ' Enter runs before the outer Try, so it is not timed and its faults are not reported. It
         ' records the incoming values of scal and erMsg, not the results.

@@ -25,6 +25,9 @@ Public Class GeneralLedgerEntry
         ' Names the invoice entry part (024) uses: the payables source, and the payments posted against it.
         Accounts_Payable = AP
         ACPayments = Expenses + 1
+        ' Sources the BelteLin (070) files post under: AP checks and the automated AR process.
+        APCheck = ACPayments + 1
+        ARProcess = ACPayments + 2
     End Enum
 
     Private mGLID As Integer

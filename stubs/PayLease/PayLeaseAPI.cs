@@ -1,0 +1,82 @@
+// Stand-in for the PayLease payment gateway client: a plain gateway that keeps the properties, residents
+// and transactions it is given in memory (no host is called). Only the members the project's files call.
+using System;
+using System.Collections.Generic;
+using System.Data;
+using System.Linq;
+using PayLeaseAPI.Classes;
+using PayLeaseAPI.Classes.Response;
+
+namespace PayLease
+{
+    public class PayLeaseAPI
+    {
+        private const string Valid = "VALID";
+        private readonly Dictionary<string, Property> _properties = new Dictionary<string, Property>(StringComparer.OrdinalIgnoreCase);
+        private readonly Dictionary<string, Resident> _residents = new Dictionary<string, Resident>(StringComparer.OrdinalIgnoreCase);
+
+        public bool CheckCredentials(ref string code, ref string eMsg)
+        {
+            code = Valid;
+            return true;
+        }
+
+        public bool GetProperties(string pmid, string propertyId, bool includePaymentFields, bool includeResidents, ref List<Property> properties, ref string eMsg)
+        {
+            properties = _properties.Values.Where(p => string.IsNullOrEmpty(propertyId) || string.Equals(p.PropertyID, propertyId, StringComparison.OrdinalIgnoreCase)).ToList();
+            return true;
+        }
+
+        public bool AddProperty(Property property, ref string code, ref string eMsg)
+        {
+            if (property == null || string.IsNullOrEmpty(property.PropertyID))
+            {
+                code = "INVALID";
+                eMsg = "The property has no PropertyID.";
+                return false;
+            }
+            _properties[property.PropertyID] = property;
+            code = Valid;
+            return true;
+        }
+
+        public bool RemoveProperty(string propertyId, ref string code, ref string eMsg)
+        {
+            code = _properties.Remove(propertyId ?? "") ? Valid : "NOT FOUND";
+            return true;
+        }
+
+        public bool GetResidents(string propertyId, string pmid, string residentId, string firstName, string lastName, ref List<ResidentResponse> residents, ref string eMsg)
+        {
+            residents = _residents.Values
+                .Where(r => string.Equals(r.PropertyID, propertyId, StringComparison.OrdinalIgnoreCase))
+                .Where(r => string.IsNullOrEmpty(residentId) || string.Equals(r.ResidentID, residentId, StringComparison.OrdinalIgnoreCase))
+                .Select(r => new ResidentResponse { ResidentID = r.ResidentID, FirstName = r.FirstName, LastName = r.LastName, Phone = r.Phone, RentAmount = r.Amount })
+                .ToList();
+            return true;
+        }
+
+        public bool SetResidents(List<Resident> residents, ref List<Result> results, ref string eMsg)
+        {
+            var table = new DataTable();
+            table.Columns.Add("ResidentID", typeof(string));
+            table.Columns.Add("UserImported", typeof(bool));
+            table.Columns.Add("Message", typeof(string));
+            results = new List<Result>();
+            foreach (var r in residents ?? new List<Resident>())
+            {
+                bool ok = !string.IsNullOrEmpty(r.ResidentID);
+                if (ok) _residents[r.ResidentID] = r;
+                results.Add(new Result(table.Rows.Add(r.ResidentID, ok, ok ? "" : "The resident has no ResidentID.")));
+            }
+            return true;
+        }
+
+        public bool GetResidentTransactionHistory(string secondaryResidentId, ref List<Transaction> transactions, ref string eMsg)
+        {
+            // No payments pass through this gateway, so no resident has any history.
+            transactions = new List<Transaction>();
+            return true;
+        }
+    }
+}
