@@ -5,6 +5,12 @@ Imports AlmeVo
 Public Module Globals
 	Private mDT As CaliberData.Data
 	Public gCore As Core
+	''' <summary>The brand name the forms' message boxes show (held in AlmeVo.Globals).</summary>
+	Public ReadOnly Property gBrandName As String
+		Get
+			Return AlmeVo.Globals.gBrandName
+		End Get
+	End Property
 	Private bLoadedCols As Boolean = False
 	Private marFills As ArrayList
 	Private mColIndex As Integer = 0

@@ -58,7 +58,7 @@ Partial Public Class Import
                 'If there are any columns in the mDTInput that are not defined with a type, then this new column gets added by default as a 
                 'datetime column because of the function AddDataColNamesInput in Datafile.vb after this column is mapped properly by the user it is not deleted.
                 'The code below checks for mDTInput date columns and attempts to change their type.
-                For Each objColumn As CommonClasses.Columns.Column In mArDestCols
+                For Each objColumn As Column In mArDestCols
                     If objColumn.IsLinkTable Then
 
                         ' Link columns get a string column under the display name. It is renamed
@@ -92,13 +92,13 @@ Partial Public Class Import
                 If mImportDef.ImportTypeEnum = Globals.ImportTypes.Lockbox Then
                     'for lockbox the PostingCode columns come first
                     Dim _alColumns As New ArrayList
-                    For Each objColumn As CommonClasses.Columns.Column In mArDestCols
+                    For Each objColumn As Column In mArDestCols
                         If objColumn.SystemColName = "PostingCode" Then
                             _alColumns.Add(objColumn)
                         End If
                     Next
 
-                    For Each objColumn As CommonClasses.Columns.Column In mArDestCols
+                    For Each objColumn As Column In mArDestCols
                         If Not _alColumns.Contains(objColumn) Then
                             _alColumns.Add(objColumn)
                         End If

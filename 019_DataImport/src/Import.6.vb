@@ -44,7 +44,7 @@ Partial Public Class Import
             End If
 
             Dim sSQL As String = ""
-            Dim eAcctSetting As AccountNumberSettings = AccountNumberSettings.SetGrantor
+            Dim eAcctSetting As AccountNumberSettings = AccountNumberSettings.[Global]
             Dim eARBasis As AccountingBasis
             Dim bExtendAddressToUnits As Boolean
             Dim arParams As New ArrayList
@@ -97,7 +97,7 @@ Partial Public Class Import
             If Not DT.SelectFill(sSQL, "ExistingUnitAccounts", ds, erMsg) Then Return False
             sSQL = "EXEC [LoadAllUnitAccountContactsFromClientID] " & iNull(iClientID)
             If Not DT.SelectFill(sSQL, "ExistingContacts", ds, erMsg) Then Return False
-            sSQL = "SELECT * FROM CFData WHERE IsDeleted = 0 AND (RefType = " & iNull(ObjectTypes.UnitAccounts, 1) & " OR RefType = " & iNull(ObjectTypes.UnitAccountContact, 1) & " OR RefType = " & iNull(ObjectTypes.Contact, 1) & ")"
+            sSQL = "SELECT * FROM CFData WHERE IsDeleted = 0 AND (RefType = " & iNull(ObjectTypes.UnitAccount, 1) & " OR RefType = " & iNull(ObjectTypes.Contact, 1) & " OR RefType = " & iNull(ObjectTypes.Contact, 1) & ")"
             If Not DT.SelectFill(sSQL, "ExistingCFData", ds, erMsg) Then Return False
             sSQL = "SELECT l.UnitAccountContactID, l.ContactID, l.UnitAccountID FROM LinkContactToUnitAccount l INNER JOIN UnitAccounts ua ON ua.UnitAccountID = l.UnitAccountID WHERE l.IsDeleted = 0 AND ua.IsDeleted = 0 AND ua.ClientID = " & iNull(iClientID, 1)
             If Not DT.SelectFill(sSQL, "ExistingLinkContactToUnitAccount", ds, erMsg) Then Return False

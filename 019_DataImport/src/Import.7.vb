@@ -12,7 +12,7 @@ Partial Public Class Import
             cEmailAddress = New EmailAddress
             With cEmailAddress
                 .Email = xNullFunctions.sNull(dr(columnName), 0, True).Trim()
-                .EmailType = AlmeVo.Enums.EmailTypes.NONE
+                .EmailType = AlmeVo.Enums.EmailTypes.Personal
                 .NameOption = nameOption
                 .RefType = 24
                 .RefID = cOwnerContactID
@@ -45,7 +45,7 @@ Partial Public Class Import
             For Each dr As DataRow In mmMDS.Tables("MMDefault").Rows
                 Dim setting As New MailingMatrixSetting
                 setting.MailingMatrixID = AlmeVo.xNullFunctions.iNull(dr("MailingMatrixID"), 0, True)
-                setting.UserType = MailingMatrixItem.UserTypes.Contact
+                setting.UserType = CommonClasses.MailingMatrixItem.UserTypes.Contact
                 setting.Correspondence = AlmeVo.xNullFunctions.sNull(dr("Correspondence"), 0, True)
                 cnt.MailingMatrices.Add(setting)
             Next

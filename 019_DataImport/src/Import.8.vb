@@ -86,7 +86,7 @@ Partial Public Class Import
                         ' The new client goes into the in-memory client list only when that list
                         ' has been loaded.
                         If gCore IsNot Nothing AndAlso gCore.Clients IsNot Nothing Then gCore.Clients.Add(nC)
-                        Dim ng As New Group
+                        Dim ng As New Common_Objects.Group
                         ' The group needs the ClientID assigned by the save above. Its parent is
                         ' the client itself, and it copies the client's name and code.
                         ng.ClientID = nC.ClientID
@@ -238,7 +238,7 @@ Partial Public Class Import
                         Next
                         nC.IsActive = True
                         nC.RoutingNumber = sNull(rr("RoutingNumber"))
-                        nC.State = ObjectStates.Active
+                        nC.State = AlmeVo.Enums.ObjectStates.[New]
 
                         nC.UnitAccountID = iNull(rr("UnitAccountID"))
 
@@ -277,7 +277,7 @@ Partial Public Class Import
                             nP.StartDate = New Date(Date.Today.Year, Date.Today.Month, 1).AddDays(-1)
                         End If
 
-                        nP.State = ObjectStates.Active
+                        nP.State = AlmeVo.Enums.ObjectStates.[New]
                         nP.UnitAccountID = iNull(rr("UnitAccountID"))
                         If Not nP.Save(erMsg) Then Return False
                     Else

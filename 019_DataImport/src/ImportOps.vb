@@ -209,13 +209,13 @@ Partial Public Class Import
                         End Try
                         'if owner is an entity, use the "entity contact" naming option.
                         If xNullFunctions.sNull(dr("OwnerEntity"), 0, True) <> "" Then
-                            ph.NameOption = AlmeVo.Enums.NameOptions.EntityContact
+                            ph.NameOption = AlmeVo.Enums.NameOptions.Entity
                         Else
-                            ph.NameOption = AlmeVo.Enums.NameOptions.None
+                            ph.NameOption = AlmeVo.Enums.NameOptions.FirstOwner
                         End If
                         ph.RefType = AlmeVo.Enums.ObjectTypes.Contact
                         ph.RefID = myDataContact.ContactID
-                        ph.State = AlmeVo.Enums.ObjectStates.Live
+                        ph.State = AlmeVo.Enums.ObjectStates.[New]
                         ph.PhoneType = CInt(col.ColumnName.Substring(9))
                         ph.IsPrimary = True
                         'check that the phone doesn't already exist.
@@ -235,10 +235,10 @@ Partial Public Class Import
                             Globals.ParsePhoneNumber(tempTelephone, ph.AreaCode, ph.Number, ph.Extension)
                         Catch ex As Exception
                         End Try
-                        ph.NameOption = AlmeVo.Enums.NameOptions.Name2
+                        ph.NameOption = AlmeVo.Enums.NameOptions.SecondOwner
                         ph.RefType = AlmeVo.Enums.ObjectTypes.Contact
                         ph.RefID = myDataContact.ContactID
-                        ph.State = AlmeVo.Enums.ObjectStates.Live
+                        ph.State = AlmeVo.Enums.ObjectStates.[New]
                         ph.PhoneType = CInt(col.ColumnName.Substring(10))
                         ph.IsPrimary = True
                         'check that the phone doesn't already exist.
@@ -275,16 +275,16 @@ Partial Public Class Import
             If xNullFunctions.sNull(dr("OwnerEmail"), 0, True).Trim <> "" Then
                 Dim ea As New CommonClasses.EmailAddress
                 ea.Email = xNullFunctions.sNull(dr("OwnerEmail"), 0, True).Trim
-                ea.EmailType = AlmeVo.Enums.EmailTypes.Business
+                ea.EmailType = AlmeVo.Enums.EmailTypes.Work
                 'if owner is an entity, use the "entity contact" naming option.
                 If myDataContact.Entity <> "" Then
-                    ea.NameOption = AlmeVo.Enums.NameOptions.EntityContact
+                    ea.NameOption = AlmeVo.Enums.NameOptions.Entity
                 Else
-                    ea.NameOption = AlmeVo.Enums.NameOptions.None
+                    ea.NameOption = AlmeVo.Enums.NameOptions.FirstOwner
                 End If
                 ea.RefType = AlmeVo.Enums.ObjectTypes.Contact
                 ea.RefID = myDataContact.ContactID
-                ea.State = AlmeVo.Enums.ObjectStates.Live
+                ea.State = AlmeVo.Enums.ObjectStates.[New]
                 ea.UseInMailMatrix = True
                 ea.IsPrimary = True
                 myDataContact.EmailAddresses.Add(ea)
@@ -374,14 +374,14 @@ Partial Public Class Import
                         End Try
                         'if occ is an entity, use the "entity contact" naming option.
                         If xNullFunctions.sNull(dr("OccEntity"), 0, True) <> "" Then
-                            ph.NameOption = AlmeVo.Enums.NameOptions.EntityContact
+                            ph.NameOption = AlmeVo.Enums.NameOptions.Entity
                         Else
-                            ph.NameOption = AlmeVo.Enums.NameOptions.None
+                            ph.NameOption = AlmeVo.Enums.NameOptions.FirstOwner
                         End If
-                        ph.NameOption = AlmeVo.Enums.NameOptions.None
+                        ph.NameOption = AlmeVo.Enums.NameOptions.FirstOwner
                         ph.RefType = AlmeVo.Enums.ObjectTypes.Contact
                         ph.RefID = myOccDataContact.ContactID
-                        ph.State = AlmeVo.Enums.ObjectStates.Live
+                        ph.State = AlmeVo.Enums.ObjectStates.[New]
                         ph.PhoneType = CInt(col.ColumnName.Substring(7))
                         ph.IsPrimary = True
                         If myOccDataContact.ContactID > 0 Then
@@ -400,10 +400,10 @@ Partial Public Class Import
                             Globals.ParsePhoneNumber(tempTelephone, ph.AreaCode, ph.Number, ph.Extension)
                         Catch ex As Exception
                         End Try
-                        ph.NameOption = AlmeVo.Enums.NameOptions.Name2
+                        ph.NameOption = AlmeVo.Enums.NameOptions.SecondOwner
                         ph.RefType = AlmeVo.Enums.ObjectTypes.Contact
                         ph.RefID = myOccDataContact.ContactID
-                        ph.State = AlmeVo.Enums.ObjectStates.Live
+                        ph.State = AlmeVo.Enums.ObjectStates.[New]
                         ph.PhoneType = CInt(col.ColumnName.Substring(8))
                         ph.IsPrimary = True
                         If myOccDataContact.ContactID > 0 Then
@@ -436,16 +436,16 @@ Partial Public Class Import
             If xNullFunctions.sNull(dr("OccEmail"), 0, True).Trim <> "" Then
                 Dim ea As New CommonClasses.EmailAddress
                 ea.Email = xNullFunctions.sNull(dr("OccEmail"), 0, True).Trim
-                ea.EmailType = AlmeVo.Enums.EmailTypes.Business
+                ea.EmailType = AlmeVo.Enums.EmailTypes.Work
                 'if occ is an entity, use the "entity contact" naming option.
                 If myOccDataContact.Entity <> "" Then
-                    ea.NameOption = AlmeVo.Enums.NameOptions.EntityContact
+                    ea.NameOption = AlmeVo.Enums.NameOptions.Entity
                 Else
-                    ea.NameOption = AlmeVo.Enums.NameOptions.None
+                    ea.NameOption = AlmeVo.Enums.NameOptions.FirstOwner
                 End If
                 ea.RefType = AlmeVo.Enums.ObjectTypes.Contact
                 ea.RefID = myOccDataContact.ContactID
-                ea.State = AlmeVo.Enums.ObjectStates.Live
+                ea.State = AlmeVo.Enums.ObjectStates.[New]
                 ea.UseInMailMatrix = True
                 ea.IsPrimary = True
                 myOccDataContact.EmailAddresses.Add(ea)
@@ -514,7 +514,7 @@ Partial Public Class Import
                 myUnitAccount = New Common_Objects.UnitAccount
             End If
             myUnitAccount.PriorAccountNumber = xNullFunctions.sNull(dr("PriorAccountNumber"), 0, True)
-            myUnitAccount.AccountType = Common_Objects.UnitAccount.AccountTypes.Account
+            myUnitAccount.AccountType = Common_Objects.UnitAccount.AccountTypes.Owner
             myUnitAccount.ARBasis = arBasis
             myUnitAccount.ClientID = iClientID
             myUnitAccount.GroupID = iGroupID
@@ -548,7 +548,7 @@ Partial Public Class Import
                         note.NoteDate = Today
                         note.RefID = myUnitAccount.ID
                         note.RefType = Enums.ObjectTypes.UnitAccount
-                        note.Type = Enums.NoteTypes.GroupMemberNote
+                        note.Type = Enums.NoteTypes.UnitAccount
                         If Not note.Save(erMsg, CInt(xNullFunctions.iNull(iClientID, 0, True))) Then
                             Return False
                         End If
@@ -635,7 +635,7 @@ Partial Public Class Import
                 If col.ColumnName.StartsWith("CF__") Then
                     If xNullFunctions.sNull(dr(col.ColumnName), 0, True) <> "" Then
                         Dim lRefID As Integer = 0
-                        Dim lRefType As AlmeVo.Enums.ObjectTypes = Enums.ObjectTypes.UnitContact
+                        Dim lRefType As AlmeVo.Enums.ObjectTypes = Enums.ObjectTypes.Contact
                         Select Case CType(col.AutoIncrementStep, AlmeVo.Enums.ObjectTypes)
                             Case Enums.ObjectTypes.Unit
                                 lRefID = myUnit.UnitID

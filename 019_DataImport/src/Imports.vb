@@ -199,15 +199,15 @@ Partial Public Class Import
 
 							End Try
 							If AlmeVo.xNullFunctions.sNull(dr("OwnerEntity")) <> "" Then
-								ph.NameOption = AlmeVo.Enums.NameOptions.Full
+								ph.NameOption = AlmeVo.Enums.NameOptions.Entity
 							Else
-								ph.NameOption = AlmeVo.Enums.NameOptions.None
+								ph.NameOption = AlmeVo.Enums.NameOptions.FirstOwner
 							End If
-							ph.RefType = AlmeVo.Enums.ObjectTypes.ContactPerson
+							ph.RefType = AlmeVo.Enums.ObjectTypes.Contact
 							' For a new contact ContactID is still 0 here, because the contact
 							' is saved further down.
 							ph.RefID = coContact.ContactID
-							ph.State = AlmeVo.Enums.ObjectStates.Normal
+							ph.State = AlmeVo.Enums.ObjectStates.[New]
 							ph.PhoneType = dc.ColumnName.Substring(9)
 							' Every imported phone is flagged primary, including the second
 							' person's.
@@ -225,10 +225,10 @@ Partial Public Class Import
 							Catch ex As Exception
 
 							End Try
-							ph.NameOption = AlmeVo.Enums.NameOptions.Secondary
-							ph.RefType = AlmeVo.Enums.ObjectTypes.ContactPerson
+							ph.NameOption = AlmeVo.Enums.NameOptions.SecondOwner
+							ph.RefType = AlmeVo.Enums.ObjectTypes.Contact
 							ph.RefID = coContact.ContactID
-							ph.State = AlmeVo.Enums.ObjectStates.Normal
+							ph.State = AlmeVo.Enums.ObjectStates.[New]
 							ph.PhoneType = dc.ColumnName.Substring(10)
 							ph.IsPrimary = True
 							coContact.Phones.Add(ph)
@@ -260,21 +260,21 @@ Partial Public Class Import
 					em.Email = AlmeVo.xNullFunctions.sNull(dr("OwnerEmail")).Trim()
 					em.EmailType = AlmeVo.Enums.EmailTypes.Work
 					If coContact.Entity <> "" Then
-						em.NameOption = AlmeVo.Enums.NameOptions.Full
+						em.NameOption = AlmeVo.Enums.NameOptions.Entity
 					Else
-						em.NameOption = AlmeVo.Enums.NameOptions.None
+						em.NameOption = AlmeVo.Enums.NameOptions.FirstOwner
 					End If
-					em.RefType = AlmeVo.Enums.ObjectTypes.ContactPerson
+					em.RefType = AlmeVo.Enums.ObjectTypes.Contact
 					em.RefID = coContact.ContactID
-					em.State = AlmeVo.Enums.ObjectStates.Normal
+					em.State = AlmeVo.Enums.ObjectStates.[New]
 					em.UseInMailMatrix = True
 					em.IsPrimary = True
 					coContact.EmailAddresses.Add(em)
 				End If
 				' An entity uses the full name on every address. Otherwise the first person's
 				' addresses carry no name option and the second person's carry Secondary.
-				Dim emPrimary As AlmeVo.Enums.NameOptions = If(coContact.Entity <> "", AlmeVo.Enums.NameOptions.Full, AlmeVo.Enums.NameOptions.None)
-				Dim emSecondary As AlmeVo.Enums.NameOptions = If(coContact.Entity <> "", AlmeVo.Enums.NameOptions.Full, AlmeVo.Enums.NameOptions.Secondary)
+				Dim emPrimary As AlmeVo.Enums.NameOptions = If(coContact.Entity <> "", AlmeVo.Enums.NameOptions.Entity, AlmeVo.Enums.NameOptions.FirstOwner)
+				Dim emSecondary As AlmeVo.Enums.NameOptions = If(coContact.Entity <> "", AlmeVo.Enums.NameOptions.Entity, AlmeVo.Enums.NameOptions.SecondOwner)
 
 				Dim emailMappings = New List(Of (String, Boolean, AlmeVo.Enums.NameOptions)) From {
 								  ("PrimaryOwner1Email", True, emPrimary),
@@ -349,14 +349,14 @@ Partial Public Class Import
 
 								End Try
 								If AlmeVo.xNullFunctions.sNull(dr("OccEntity")) <> "" Then
-									ph.NameOption = AlmeVo.Enums.NameOptions.Full
+									ph.NameOption = AlmeVo.Enums.NameOptions.Entity
 								Else
-									ph.NameOption = AlmeVo.Enums.NameOptions.None
+									ph.NameOption = AlmeVo.Enums.NameOptions.FirstOwner
 								End If
-								ph.NameOption = AlmeVo.Enums.NameOptions.None
-								ph.RefType = AlmeVo.Enums.ObjectTypes.ContactPerson
+								ph.NameOption = AlmeVo.Enums.NameOptions.FirstOwner
+								ph.RefType = AlmeVo.Enums.ObjectTypes.Contact
 								ph.RefID = coContact.ContactID
-								ph.State = AlmeVo.Enums.ObjectStates.Normal
+								ph.State = AlmeVo.Enums.ObjectStates.[New]
 								ph.PhoneType = dc.ColumnName.Substring(7)
 								ph.IsPrimary = True
 								coOccContact.Phones.Add(ph)
@@ -370,10 +370,10 @@ Partial Public Class Import
 								Catch ex As Exception
 
 								End Try
-								ph.NameOption = AlmeVo.Enums.NameOptions.Secondary
-								ph.RefType = AlmeVo.Enums.ObjectTypes.ContactPerson
+								ph.NameOption = AlmeVo.Enums.NameOptions.SecondOwner
+								ph.RefType = AlmeVo.Enums.ObjectTypes.Contact
 								ph.RefID = coContact.ContactID
-								ph.State = AlmeVo.Enums.ObjectStates.Normal
+								ph.State = AlmeVo.Enums.ObjectStates.[New]
 								ph.PhoneType = dc.ColumnName.Substring(8)
 								ph.IsPrimary = True
 								coOccContact.Phones.Add(ph)
@@ -399,13 +399,13 @@ Partial Public Class Import
 						em.Email = AlmeVo.xNullFunctions.sNull(dr("OccEmail")).Trim()
 						em.EmailType = AlmeVo.Enums.EmailTypes.Work
 						If coOccContact.Entity <> "" Then
-							em.NameOption = AlmeVo.Enums.NameOptions.Full
+							em.NameOption = AlmeVo.Enums.NameOptions.Entity
 						Else
-							em.NameOption = AlmeVo.Enums.NameOptions.None
+							em.NameOption = AlmeVo.Enums.NameOptions.FirstOwner
 						End If
-						em.RefType = AlmeVo.Enums.ObjectTypes.ContactPerson
+						em.RefType = AlmeVo.Enums.ObjectTypes.Contact
 						em.RefID = coOccContact.ContactID
-						em.State = AlmeVo.Enums.ObjectStates.Normal
+						em.State = AlmeVo.Enums.ObjectStates.[New]
 						em.UseInMailMatrix = True
 						em.IsPrimary = True
 						coOccContact.EmailAddresses.Add(em)
@@ -456,7 +456,7 @@ Partial Public Class Import
 								' ContactID from before the save, which is 0 for a new
 								' contact.
 								em.RefID = coContact.ContactID
-								em.RefType = AlmeVo.Enums.ObjectTypes.ContactPerson
+								em.RefType = AlmeVo.Enums.ObjectTypes.Contact
 								If Not em.Save(New CaliberData.ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), erMsg) Then Return False
 							End If
 						Next
@@ -473,7 +473,7 @@ Partial Public Class Import
 					End If
 
 					coUnitAccount.PriorAccountNumber = AlmeVo.xNullFunctions.sNull(dr("PriorAccountNumber"))
-					coUnitAccount.AccountType = Common_Objects.UnitAccount.AccountTypes.Standard
+					coUnitAccount.AccountType = Common_Objects.UnitAccount.AccountTypes.Owner
 					coUnitAccount.ARBasis = arBasis
 					coUnitAccount.ClientID = iClientID
 					coUnitAccount.GroupID = iGroupID
@@ -509,7 +509,7 @@ Partial Public Class Import
 							' first to have an ID.
 							coNote.RefID = coUnitAccount.ID
 							coNote.RefType = AlmeVo.Enums.ObjectTypes.UnitAccount
-							coNote.Type = AlmeVo.Enums.NoteTypes.Note
+							coNote.Type = AlmeVo.Enums.NoteTypes.UnitAccount
 							If bSave Then If Not coNote.Save(erMsg, AlmeVo.xNullFunctions.iNull(iClientID)) Then Return False
 						End If
 					End If
@@ -570,7 +570,7 @@ Partial Public Class Import
 							Select Case CType(dc.AutoIncrementStep, AlmeVo.Enums.ObjectTypes)
 								Case AlmeVo.Enums.ObjectTypes.Unit : iVal = auUnit.UnitID : objType = AlmeVo.Enums.ObjectTypes.Unit
 								Case AlmeVo.Enums.ObjectTypes.UnitAccount : iVal = coUnitAccount.ID : objType = AlmeVo.Enums.ObjectTypes.UnitAccount
-								Case AlmeVo.Enums.ObjectTypes.ContactPerson : iVal = coContact.ContactID : objType = AlmeVo.Enums.ObjectTypes.ContactPerson
+								Case AlmeVo.Enums.ObjectTypes.Contact : iVal = coContact.ContactID : objType = AlmeVo.Enums.ObjectTypes.Contact
 							End Select
 
 							If bSave Then

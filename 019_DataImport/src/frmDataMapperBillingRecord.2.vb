@@ -1,6 +1,5 @@
 Option Explicit On
 Imports System.Data.SqlClient
-Imports DataCore.Globals
 Imports CommonObjects.Globals
 Imports Common_Objects
 Imports DataImport.Const_Renamed
@@ -251,7 +250,7 @@ Partial Public Class frmDataMapperBillingRecord
                 ' The Column object rides on the row's Tag, so each grid row carries its own
                 ' source description.
                 r.Tag = c
-                r.CreateCells(dgv, c.RowImg(imgLocks, True))
+                r.CreateCells(dgv, c.ColArray(imgLocks, True))
                 dgv.Rows.Add(r)
             Next
             ' Only the first table is used. Any later sheets in the file are ignored.

@@ -233,7 +233,7 @@ Public Class frmDataMapperLockbox
 
                         dgvr.Tag = gcol
 
-                        dgvr.CreateCells(Me.dgExcelSource, gcol.Image(Me.imgLocks, True))
+                        dgvr.CreateCells(Me.dgExcelSource, gcol.ColArray(Me.imgLocks, True))
 
                         .Rows.Add(dgvr)
                     Next
@@ -401,7 +401,7 @@ Public Class frmDataMapperLockbox
 
                     dgvr.Tag = col
 
-                    dgvr.CreateCells(dgDestination, col.Image(imgLocks, True))
+                    dgvr.CreateCells(dgDestination, col.ColArray(imgLocks, True))
 
                     dgDestination.Rows.Add(dgvr)
 

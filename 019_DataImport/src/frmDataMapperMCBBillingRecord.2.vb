@@ -7,7 +7,6 @@ Partial Public Class frmDataMapperMCBBillingRecord
     Private WithEvents bwSaveProcess As System.ComponentModel.BackgroundWorker
 
 #Region " Private Variables "
-    Private Property imgLocks As System.Windows.Forms.ImageList
 
     Private mRectWid As Integer = 6
     Private mRectHt As Integer = 16

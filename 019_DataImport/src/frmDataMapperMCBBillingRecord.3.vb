@@ -11,7 +11,6 @@ Imports SharedObjects.Classes
 Partial Public Class frmDataMapperMCBBillingRecord
     Inherits DevExpress.XtraEditors.XtraForm
 
-    Private ReadOnly MUST_HAVE_ONE_OF_THESE As List(Of String) = New List(Of String)() From {"ClientCode", "ClientName"}
     Private isFirstTimeLoad As Object = True
 
     ''' <summary>

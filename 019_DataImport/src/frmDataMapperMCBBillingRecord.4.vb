@@ -40,7 +40,7 @@ Partial Public Class frmDataMapperMCBBillingRecord
             If Not Globals.DT.SelectFill(sSQL, "ImportParameters", mDS, erMsg) Then Return False
             For Each aRow As DataRow In mDS.Tables("ImportParameters").Select("", "DisplayOrder")
                 Dim dataCol As New Column
-                dataCol.DataType = CType(xNullFunctions.iNull(aRow("DataType"), 0, True), CaliberData.Globals.DataTypes)
+                dataCol.DataType = CType(xNullFunctions.iNull(aRow("DataType"), 0, True), Globals.DataTypes)
                 dataCol.TableName = mDS.Tables(0).TableName
                 dataCol.SystemColName = xNullFunctions.sNull(aRow("ImportColumnName"), 0, True)
                 dataCol.DisplayColumnName = xNullFunctions.sNull(aRow("ImportColDisplayName"), 0, True)
@@ -66,7 +66,7 @@ Partial Public Class frmDataMapperMCBBillingRecord
                 If Not dataCol.IsHidden Then
                     Dim tempDGVR As New DataGridViewRow
                     tempDGVR.Tag = dataCol
-                    tempDGVR.CreateCells(dgDestination, dataCol.ToArBoolean(imgLocks, False))
+                    tempDGVR.CreateCells(dgDestination, dataCol.ColArray(imgLocks, False))
                     dgDestination.Rows.Add(tempDGVR)
                     ' The tooltips are set after Rows.Add, and they rely on cells 2 and 3 being
                     ' the required and unique columns.

@@ -408,7 +408,7 @@ Partial Public Class frmDataMapperMCBBillingRecord
                 'get the first item from billing Items Table with clientID and the selected billing type.
 
                 Dim billingRow As DataRow = mBillingItemsTable.AsEnumerable.FirstOrDefault(Function(x) x.Field(Of Integer)("ClientID") = clientID AndAlso
-                                                CType(x.Field(Of Integer)("BillingTypeID"), MCBBillingType) = billingType)
+                                                x.Field(Of Integer)("BillingTypeID") = billingType.BillingTypeID)
 
                 If billingRow IsNot Nothing Then
 

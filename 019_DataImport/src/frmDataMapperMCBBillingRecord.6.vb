@@ -236,7 +236,7 @@ Partial Public Class frmDataMapperMCBBillingRecord
             OrElse TypeOf ctl Is DJButton _
             OrElse TypeOf ctl Is Button _
             OrElse TypeOf ctl Is TextBox _
-            OrElse TypeOf ctl Is DevExpress.XtraEditors.ComboBox _
+            OrElse TypeOf ctl Is DevExpress.XtraEditors.ComboBoxEdit _
             OrElse TypeOf ctl Is NumericUpDown _
             OrElse TypeOf ctl Is DataGridView _
             OrElse TypeOf ctl Is DJTextBox _

@@ -74,7 +74,7 @@ Partial Public Class frmDataMapperMCBBillingRecord
     Dim mExDS As DataSet
     Dim mDS As DataSet
     Dim mDTType As DataTable
-    Dim mLineRegion As Drawing.Rectangle
+    Dim mLineRegion As System.Drawing.Rectangle
     ''' <summary>
     ''' ArrayList stores Object, so every read from this list needs a cast back to the element type.
     ''' </summary>

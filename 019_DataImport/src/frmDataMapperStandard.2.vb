@@ -129,7 +129,7 @@ Partial Public Class frmDataMapperStandard
                         xNullFunctions.sNull(r("IdentityField")), _
                         xNullFunctions.iNull(r("ImportTypeEnum")) _
                         )
-            DirectCast(cmbImporttype.Items, ControlsLib.ObservableRangeCollection(Of Object)).Add(ito)
+            cmbImporttype.Items.Add(ito)
 
         Next
     End Sub
@@ -197,7 +197,7 @@ Partial Public Class frmDataMapperStandard
                 If tbl.Rows.Count > 0 Then
                     For Each col As DataColumn In tbl.Columns
 
-                        Dim pdcolNew As New Common_Classes.Column
+                        Dim pdcolNew As New Column
                         ' Every source column is typed as string, whatever type the reader gave
                         ' the DataColumn.
                         pdcolNew.DataType = Globals.DataTypes.dtString

@@ -115,7 +115,7 @@ Partial Public Class frmDataMapperStandard
         Try
 
             Select Case mBaseImportType
-                Case ImportTypes.None
+                Case ImportTypes.StandardData
                     Return LoadStandardDestinationImportProperties(impType, erMsg)
                 Case ImportTypes.BillingRecords
                     Return LoadBillingRecordDestinationImportProperties(impType, erMsg)

@@ -442,7 +442,7 @@ Partial Public Class frmDataMapperStandard
 
                 ' Only custom fields whose RefType is CLIENT, PARCEL or OWNER become destination
                 ' columns. Rows with any other RefType are skipped.
-                Dim filteredRows() As DataRow = mDS.Tables("UnitCustomFields").Select("RefType = " & iNull(Enums.ObjectTypes.CLIENT, 1) & " OR RefType = " & iNull(Enums.ObjectTypes.PARCEL, 1) & " OR RefType = " & iNull(Enums.ObjectTypes.OWNER, 1))
+                Dim filteredRows() As DataRow = mDS.Tables("UnitCustomFields").Select("RefType = " & iNull(Enums.ObjectTypes.CLIENT, 1) & " OR RefType = " & iNull(Enums.ObjectTypes.Unit, 1) & " OR RefType = " & iNull(Enums.ObjectTypes.OWNER, 1))
                 For Each pRow As DataRow In filteredRows
                     intCurrentOrder += 1
                     Dim selCol As New Column

@@ -171,7 +171,7 @@ Partial Class frmDataMapperStandard
         '
         Me.cmbImporttype.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.cmbImporttype.AutoCompleteCustomSource = CType(resources.GetObject("cmbImporttype.AutoCompleteCustomSource"), System.Collections.ObjectModel.Collection(Of String))
+        Me.cmbImporttype.AutoCompleteCustomSource = CType(resources.GetObject("cmbImporttype.AutoCompleteCustomSource"), System.Windows.Forms.AutoCompleteStringCollection)
         Me.cmbImporttype.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.None
         Me.cmbImporttype.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.None
         Me.cmbImporttype.DrawMode = System.Windows.Forms.DrawMode.Normal
@@ -716,7 +716,7 @@ Partial Class frmDataMapperStandard
         '
         Me.cmbClients.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.cmbClients.AutoCompleteCustomSource = CType(resources.GetObject("cmbClients.AutoCompleteCustomSource"), System.Collections.ObjectModel.Collection(Of String))
+        Me.cmbClients.AutoCompleteCustomSource = CType(resources.GetObject("cmbClients.AutoCompleteCustomSource"), System.Windows.Forms.AutoCompleteStringCollection)
         Me.cmbClients.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.None
         Me.cmbClients.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.None
         Me.cmbClients.DrawMode = System.Windows.Forms.DrawMode.Normal

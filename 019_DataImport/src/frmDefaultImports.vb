@@ -32,7 +32,7 @@ Public Class frmDefaultImports
             lstImports.Items.Clear()
 
             Dim paramList As New ArrayList
-            paramList.Add(BuildParam(OleDbType.Integer, Globals.ImportTypes.Lockbox, "@ImportTypeID", ParameterDirection.Input, 0))
+            paramList.Add(BuildParam.BuildParam(OleDbType.Integer, Globals.ImportTypes.Lockbox, "@ImportTypeID", ParameterDirection.Input, 0))
 
             Dim params() As OleDbParameter = paramList.ToArray(GetType(OleDbParameter))
 
@@ -84,10 +84,10 @@ Public Class frmDefaultImports
             If sName = "" Then Exit Sub
 
             Dim paramList As New ArrayList
-            paramList.Add(BuildParam(OleDbType.Integer, Globals.ImportTypes.Lockbox, "@ImportTypeID", ParameterDirection.Input, 0))
-            paramList.Add(BuildParam(OleDbType.VarChar, sName, "@ImportDefinitionName", ParameterDirection.Input, 0))
+            paramList.Add(BuildParam.BuildParam(OleDbType.Integer, Globals.ImportTypes.Lockbox, "@ImportTypeID", ParameterDirection.Input, 0))
+            paramList.Add(BuildParam.BuildParam(OleDbType.VarChar, sName, "@ImportDefinitionName", ParameterDirection.Input, 0))
             ' Keep @NewID last: the new ID is read back by position from the end of the array.
-            paramList.Add(BuildParam(OleDbType.Integer, 0, "@NewID", ParameterDirection.Output, 0))
+            paramList.Add(BuildParam.BuildParam(OleDbType.Integer, 0, "@NewID", ParameterDirection.Output, 0))
 
             Dim params() As OleDbParameter = paramList.ToArray(GetType(OleDbParameter))
 

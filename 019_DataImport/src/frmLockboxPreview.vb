@@ -66,13 +66,13 @@ Public Class frmLockboxPreview
     End Sub
 
     Private Sub frmShowTestData_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Using LoggingService.MethodTimeLogger.Start(CommonClasses.clsLoggingService.GetLoggerName, clsLoggingService.GetTimerMessage("AR.Import Lockbox File"), sender, e)
+        Using LoggingService.MethodTimeLogger.Track(System.Reflection.MethodBase.GetCurrentMethod(), "AR.Import Lockbox File")
             LoadValues()
         End Using
     End Sub
 
     Private Sub LoadValues()
-        Using LoggingService.MethodTimeLogger.Start(CommonClasses.clsLoggingService.GetLoggerName, clsLoggingService.GetTimerMessage("AR.Import Lockbox File"))
+        Using LoggingService.MethodTimeLogger.Track(System.Reflection.MethodBase.GetCurrentMethod(), "AR.Import Lockbox File")
             dgSource.Columns.Clear()
             dgSource.Rows.Clear()
 
@@ -238,7 +238,7 @@ Public Class frmLockboxPreview
     End Sub
 
     Private Sub dgSource_ColumnHeaderMouseClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles dgSource.ColumnHeaderMouseClick
-        Using LoggingService.MethodTimeLogger.Start(CommonClasses.clsLoggingService.GetLoggerName, clsLoggingService.GetTimerMessage("AR.Import Lockbox File"), sender, e)
+        Using LoggingService.MethodTimeLogger.Track(System.Reflection.MethodBase.GetCurrentMethod(), "AR.Import Lockbox File")
             If e.ColumnIndex = 0 Then
                 dgSource.ClearSelection()
                 ' EndEdit commits a pending checkbox edit first, so the end of that edit cannot
@@ -267,7 +267,7 @@ Public Class frmLockboxPreview
     End Sub
 
     Private Sub frmLockboxPreview_Activated(sender As Object, e As EventArgs) Handles MyBase.Activated
-        Using LoggingService.MethodTimeLogger.Start(CommonClasses.clsLoggingService.GetLoggerName, clsLoggingService.GetTimerMessage("AR.Import Lockbox File"), sender, e)
+        Using LoggingService.MethodTimeLogger.Track(System.Reflection.MethodBase.GetCurrentMethod(), "AR.Import Lockbox File")
             ' This runs only on the first activation. AutoResizeColumns also resizes the tick
             ' column, so its width is set back to 30.
             If bIsFirst Then
@@ -283,19 +283,19 @@ Public Class frmLockboxPreview
     End Sub
 
     Private Sub btnContinue_Click(sender As Object, e As EventArgs) Handles btnContinue.Click
-        Using LoggingService.MethodTimeLogger.Start(CommonClasses.clsLoggingService.GetLoggerName, clsLoggingService.GetTimerMessage("AR.Import Lockbox File"), sender, e)
+        Using LoggingService.MethodTimeLogger.Track(System.Reflection.MethodBase.GetCurrentMethod(), "AR.Import Lockbox File")
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
         End Using
     End Sub
 
     Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
-        Using LoggingService.MethodTimeLogger.Start(CommonClasses.clsLoggingService.GetLoggerName, clsLoggingService.GetTimerMessage("AR.Import Lockbox File"), sender, e)
+        Using LoggingService.MethodTimeLogger.Track(System.Reflection.MethodBase.GetCurrentMethod(), "AR.Import Lockbox File")
             Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         End Using
     End Sub
 
     Private Sub btnViewReport_Click(sender As Object, e As EventArgs) Handles btnViewReport.Click
-        Using LoggingService.MethodTimeLogger.Start(CommonClasses.clsLoggingService.GetLoggerName, clsLoggingService.GetTimerMessage("AR.Import Lockbox File"), sender, e)
+        Using LoggingService.MethodTimeLogger.Track(System.Reflection.MethodBase.GetCurrentMethod(), "AR.Import Lockbox File")
 
             Dim iColSpacer As DataGridViewColumn = Nothing
             For Each col As DataGridViewColumn In dgSource.Columns
@@ -358,14 +358,14 @@ Public Class frmLockboxPreview
     ''' the grid.
     ''' </summary>
     Private Sub dgSource_Scroll(sender As Object, e As ScrollEventArgs) Handles dgSource.Scroll
-        Using LoggingService.MethodTimeLogger.Start(CommonClasses.clsLoggingService.GetLoggerName, clsLoggingService.GetTimerMessage("AR.Import Lockbox File"), sender, e)
+        Using LoggingService.MethodTimeLogger.Track(System.Reflection.MethodBase.GetCurrentMethod(), "AR.Import Lockbox File")
             dgSource.Hide()
             dgSource.Show()
             dgSource.Focus()
         End Using
     End Sub
     Private Sub ContextMenuStrip1_Opening(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip1.Opening
-        Using LoggingService.MethodTimeLogger.Start(CommonClasses.clsLoggingService.GetLoggerName, clsLoggingService.GetTimerMessage("AR.Import Lockbox File"), sender, e)
+        Using LoggingService.MethodTimeLogger.Track(System.Reflection.MethodBase.GetCurrentMethod(), "AR.Import Lockbox File")
             ' The menu opens only with a selected row and with selection on. Attribute data is
             ' available only for rows that are not grouped.
             If dgSource.SelectedRows.Count > 0 And AllowSelection Then
@@ -378,7 +378,7 @@ Public Class frmLockboxPreview
     End Sub
 
     Private Sub ViewAttributeDataToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ViewAttributeDataToolStripMenuItem.Click
-        Using LoggingService.MethodTimeLogger.Start(CommonClasses.clsLoggingService.GetLoggerName, clsLoggingService.GetTimerMessage("AR.Import Lockbox File"), sender, e)
+        Using LoggingService.MethodTimeLogger.Track(System.Reflection.MethodBase.GetCurrentMethod(), "AR.Import Lockbox File")
             If dgSource.SelectedRows.Count > 0 Then
                 Dim AttrData = sNull(dgSource.SelectedRows(0).Cells("AttributeData").Value)
                 If AttrData <> "" Then
@@ -391,7 +391,7 @@ Public Class frmLockboxPreview
     End Sub
 
     Private Sub ViewCheckToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ViewCheckToolStripMenuItem.Click
-        Using LoggingService.MethodTimeLogger.Start(CommonClasses.clsLoggingService.GetLoggerName, clsLoggingService.GetTimerMessage("AR.Import Lockbox File"), sender, e)
+        Using LoggingService.MethodTimeLogger.Track(System.Reflection.MethodBase.GetCurrentMethod(), "AR.Import Lockbox File")
             If dgSource.SelectedRows.Count > 0 Then
                 Dim LockboxCheckID As Integer = iNull(dgSource.SelectedRows(0).Cells("LockboxCheckID").Value)
                 ' A null LockboxCheckID reads as 0 and is skipped. Only the first bank with
@@ -400,7 +400,7 @@ Public Class frmLockboxPreview
                     Dim lbox = listQUAVENOVault(0)
 
                     Dim rpt As New QUAVENO.Integration("", lbox.PPBIAPICode, lbox.QUAVENOPassword)
-                    rpt.ViewCheck(QUAVENO.Integration.QUAVENOCheckTypes.Lockbox, LockboxCheckID, False, Nothing)
+                    rpt.ViewCheck(QUAVENO.Integration.QUAVENOCheckTypes.AR, LockboxCheckID, False, Nothing)
                 End If
             End If
         End Using
@@ -412,7 +412,7 @@ Public Class frmLockboxPreview
     ''' complete.
     ''' </summary>
     Private Function ValidatePPBIAPISettings(ByRef errCount As Integer) As Boolean
-        Using LoggingService.MethodTimeLogger.Start(CommonClasses.clsLoggingService.GetLoggerName, clsLoggingService.GetTimerMessage("AR.Import Lockbox File"), errCount)
+        Using LoggingService.MethodTimeLogger.Track(System.Reflection.MethodBase.GetCurrentMethod(), "AR.Import Lockbox File")
             Dim ds2 As New DataSet
             Dim sErr As String = ""
             errCount = 0

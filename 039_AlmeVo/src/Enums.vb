@@ -1751,6 +1751,10 @@ Public Class Enums
         PrimaryOwner = 1
         Owner = 2
         NonOwner = 3
+        ' Contact types the data import (019) reads mail matrix defaults for.
+        Engineer
+        Everyone
+        Occupant
     End Enum
 
     Public Enum MVCMappingTypes

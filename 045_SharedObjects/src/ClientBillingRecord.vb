@@ -153,6 +153,7 @@ Public Class ClientBillingRecord
         mAmount = xNullFunctions.sNull(dr("Amount"))
         mDescription = xNullFunctions.sNull(dr("Description"))
         mStartDate = xNullFunctions.dNull(dr("StartDate"))
+        If dr.Table.Columns.Contains("AccountNumber") Then AccountNumber = xNullFunctions.sNull(dr("AccountNumber"))
         If mStartDate.Hour > 13 Then
             mStartDate = New Date(mStartDate.Year, mStartDate.Month, mStartDate.Day, 0, 0, 0).AddDays(1)
         Else
@@ -286,6 +287,9 @@ Public Class ClientBillingRecord
             mRounding = value
         End Set
     End Property
+
+    ''' <summary>The unit account's number, when the billing query returns it.</summary>
+    Public Property AccountNumber As String = ""
 
     Public Property TAcctID() As Integer
         Get

@@ -3,7 +3,6 @@ Imports CommonClasses.Globals
 Imports Common_Objects.Globals
 Imports Common_Objects
 Imports System.IO
-Imports Alerts.Globals
 Imports SharedObjects
 Imports AlmeVo
 

@@ -262,6 +262,9 @@ Public Class ReportParam
            BoardPacketMaintenanceDateFromOption
            BoardPacketViolationDateFromOption
            BoardPacketArchitecturalDateFromOption
+           ' Flags the mass report generator (061) reads: rows of these types are not passed on as options.
+           User
+           TotParam
        End Enum
 End Class
 

@@ -443,11 +443,21 @@ namespace DevExpress.XtraBars
         protected override void OnClick(ItemClickEventArgs e) => Checked = !Checked;
     }
 
+    /// <summary>How a static item sizes itself in its bar.</summary>
+    public enum BarStaticItemSize { None, Content, Spring }
+
     /// <summary>A caption-only item (a ToolStripLabel).</summary>
     public class BarStaticItem : BarItem
     {
         StringAlignment textAlignment = StringAlignment.Near;
         public BarStaticItem() { }
+        BarStaticItemSize autoSize = BarStaticItemSize.Content;
+        /// <summary>Spring lets the item's links take the bar's spare width.</summary>
+        public BarStaticItemSize AutoSize
+        {
+            get => autoSize;
+            set { autoSize = value; foreach (var l in Links) if (l.ToolItem != null) l.ToolItem.AutoSize = value != BarStaticItemSize.None; }
+        }
         public StringAlignment TextAlignment
         {
             get => textAlignment;
@@ -507,13 +517,20 @@ namespace DevExpress.XtraBars
     {
         public BarSubItem() { }
         public BarSubItem(BarManager manager, string caption) { Caption = caption; manager?.Items.Add(this); }
+        DefaultBoolean allowDrawArrow = DefaultBoolean.Default;
+        /// <summary>False hides the drop-down arrow of the item's links.</summary>
+        public DefaultBoolean AllowDrawArrow
+        {
+            get => allowDrawArrow;
+            set { allowDrawArrow = value; foreach (var l in Links) if (l.ToolItem is ToolStripDropDownButton b) b.ShowDropDownArrow = value != DefaultBoolean.False; }
+        }
         public List<BarItem> SubItems { get; } = new List<BarItem>();
         public LinksInfo LinksPersistInfo { get; } = new LinksInfo();
         public void AddItem(BarItem item) => SubItems.Add(item);
         public void AddItems(BarItem[] items) => SubItems.AddRange(items);
         internal override ToolStripItem CreateToolItem(BarItemLink link)
         {
-            var t = new ToolStripDropDownButton();
+            var t = new ToolStripDropDownButton { ShowDropDownArrow = allowDrawArrow != DefaultBoolean.False };
             t.DropDownOpening += (s, e) =>
             {
                 t.DropDownItems.Clear();

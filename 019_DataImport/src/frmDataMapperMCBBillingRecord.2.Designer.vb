@@ -1,4 +1,4 @@
-Partial Public Class frmDataMapperSELLATECBillingRecord
+Partial Public Class frmDataMapperMCBBillingRecord
     Inherits DevExpress.XtraEditors.XtraForm
 
     'NOTE: The following procedure is required by the Windows Form Designer
@@ -11,7 +11,7 @@ Partial Public Class frmDataMapperSELLATECBillingRecord
         Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim DataGridViewCellStyle3 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim DataGridViewCellStyle4 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmDataMapperSELLATECBillingRecord))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmDataMapperMCBBillingRecord))
         Me.clientDefaultsdgv = New ControlsLib.BMDataGridView()
         Me.clientDefaultsgv = New DevExpress.XtraGrid.Views.Grid.GridView()
         Me.tabControlMain = New System.Windows.Forms.TabControl()
