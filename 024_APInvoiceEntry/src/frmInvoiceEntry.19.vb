@@ -263,14 +263,14 @@ Partial Public Class frmInvoiceEntry
     ''' The return type must match GetComboBoxItemsTHREADSAFE, because Invoke's Object result is
     ''' converted back to this collection type.
     ''' </summary>
-    Private Delegate Function DEL_GetComboBoxItems(ByVal cmb As InvoiceEntryComboBox) As ControlsLib.ObservableRangeCollection(Of Object)
+    Private Delegate Function DEL_GetComboBoxItems(ByVal cmb As InvoiceEntryComboBox) As DevExpress.XtraEditors.Repository.ComboBoxItemCollection
 
     ''' <summary>
     ''' This thread-safe function is used for getting a caliber combo boxes data source from a new thread
     ''' </summary>
     ''' <param name="cmb">The combo box control that owns the datasource.</param>
     ''' <returns>The Datasource of the caliber combo box</returns>
-    Private Function GetComboBoxItemsTHREADSAFE(ByVal cmb As InvoiceEntryComboBox) As ControlsLib.ObservableRangeCollection(Of Object)
+    Private Function GetComboBoxItemsTHREADSAFE(ByVal cmb As InvoiceEntryComboBox) As DevExpress.XtraEditors.Repository.ComboBoxItemCollection
         MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "AP.New Invoice Entry", New Object() {cmb}, False)
         Dim sw = Stopwatch.StartNew()
         Try
@@ -289,14 +289,14 @@ Partial Public Class frmInvoiceEntry
         End Try
     End Function
 
-    Private Delegate Function DEL_GetBMComboBoxItems(ByVal cmb As ControlsLib.BMComboBox) As ControlsLib.ObservableRangeCollection(Of Object)
+    Private Delegate Function DEL_GetBMComboBoxItems(ByVal cmb As ControlsLib.BMComboBox) As DevExpress.XtraEditors.Repository.ComboBoxItemCollection
 
     ''' <summary>
     ''' This thread-safe function is used for getting a caliber combo boxes data source from a new thread
     ''' </summary>
     ''' <param name="cmb">The combo box control that owns the datasource.</param>
     ''' <returns>The Datasource of the caliber combo box</returns>
-    Private Function GetBMComboBoxItemsTHREADSAFE(ByVal cmb As ControlsLib.BMComboBox) As ControlsLib.ObservableRangeCollection(Of Object)
+    Private Function GetBMComboBoxItemsTHREADSAFE(ByVal cmb As ControlsLib.BMComboBox) As DevExpress.XtraEditors.Repository.ComboBoxItemCollection
         MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "AP.New Invoice Entry", New Object() {cmb}, False)
         Dim sw = Stopwatch.StartNew()
         Try

@@ -150,7 +150,7 @@ Partial Public Class frmInvoiceEntry
                     wfa.ItemType = WorkFlowItemTypes.Invoice
                     wfa.Notes = "Vendor Insurance overridden by " & gUsr.DisplayFL
                     wfa.PersonID = gUsr.RefID
-                    wfa.PersonType = WorkFlowAction.PersonTypes.User
+                    wfa.PersonType = WorkFlowAction.PersonTypes.Employee
                     curInvoice.NewWorkFlowActions.Add(wfa)
                 Else
                     FsThemeFix()

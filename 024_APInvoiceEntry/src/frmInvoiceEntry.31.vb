@@ -392,7 +392,7 @@ Partial Public Class frmInvoiceEntry
                     ' term ID, so "4:12" selects term 12. If no term matches that ID, the current
                     ' selection stays.
                     iTermID = CInt(CType(cboVendors.SelectedItem, APClasses.InvoiceEntry.Vendor).PaymentTypesTerms.Split(CChar(":"))(1))
-                    For Each li In CType(cboPaymentTerms.Items, ControlsLib.ObservableRangeCollection(Of Object))
+                    For Each li In CType(cboPaymentTerms.Items, DevExpress.XtraEditors.Repository.ComboBoxItemCollection)
                         If li.Value = iTermID Then
                             cboPaymentTerms.SelectedItem = li
                             Exit For
@@ -409,7 +409,7 @@ Partial Public Class frmInvoiceEntry
                 If curInvoice IsNot Nothing Then
                     Dim payeeListItem As ListItem
 
-                    For Each payeeListItem In CType(cboPaymentMethods.Items, ControlsLib.ObservableRangeCollection(Of Object))
+                    For Each payeeListItem In CType(cboPaymentMethods.Items, DevExpress.XtraEditors.Repository.ComboBoxItemCollection)
                         ' For a non-vendor payee, the invoice's own payment type is selected if it
                         ' is in the list. Otherwise the selection is left unchanged.
                         If payeeListItem.Value = curInvoice.PaymentTypeID Then
@@ -460,8 +460,8 @@ Partial Public Class frmInvoiceEntry
 
                             ' Index 0 is skipped and the items from index 1 on are cast to Payee.
                             ' The new payee is selected once the reloaded list contains its ID.
-                            For i = 1 To CType(cboOtherPayees.Items, ControlsLib.ObservableRangeCollection(Of Object)).Count - 1
-                                If CType(CType(cboOtherPayees.Items, ControlsLib.ObservableRangeCollection(Of Object))(i), APClasses.Payee).PayeeID = newPayeeID Then
+                            For i = 1 To CType(cboOtherPayees.Items, DevExpress.XtraEditors.Repository.ComboBoxItemCollection).Count - 1
+                                If CType(CType(cboOtherPayees.Items, DevExpress.XtraEditors.Repository.ComboBoxItemCollection)(i), APClasses.Payee).PayeeID = newPayeeID Then
                                     cboOtherPayees.SelectedIndex = i
                                     Exit For
                                 End If

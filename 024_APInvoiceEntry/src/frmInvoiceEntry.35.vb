@@ -72,7 +72,7 @@ Partial Public Class frmInvoiceEntry
                 ' If BoardApprovedComp is on but no earlier stage is enabled, bRaiseForm stays
                 ' True. The warning therefore never shows with an empty passage.
                 If bRaiseForm Then
-                    Dim f As New frmMultiApproval(curInvoice, selectedClient.PaymentWorkflowDef, APClasses.Approval.ApproverTypes.Invoice)
+                    Dim f As New frmMultiApproval(curInvoice, selectedClient.PaymentWorkflowDef, APClasses.Approval.ApproverTypes.Board)
                     f.lblStage.Text = "Board Approved"
                     f.ShowDialog()
                     ' For example, with 2 approvals out of 3 required, the tooltip reads "2 of 3
@@ -91,7 +91,7 @@ Partial Public Class frmInvoiceEntry
                         wfa.ItemID = curInvoice.InvoiceID
                         wfa.ItemType = WorkFlowItemTypes.Invoice
                         wfa.PersonID = SharedObjects.Globals.gUsr.RefID
-                        wfa.PersonType = WorkFlowAction.PersonTypes.User
+                        wfa.PersonType = WorkFlowAction.PersonTypes.Employee
                         curInvoice.NewWorkFlowActions.Add(wfa)
                     ElseIf chkBoardApproved.Checked = False And (selectedClient.PaymentWorkflowDef.BoardApprovals) = selectedClient.PaymentWorkflowDef.BoardApprovedNum Then
                         chkBoardApproved.Checked = True

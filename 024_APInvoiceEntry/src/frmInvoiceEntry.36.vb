@@ -78,7 +78,7 @@ Partial Public Class frmInvoiceEntry
                 ' The in-app mail form is used only when beta email is on and the user has not
                 ' chosen the default mail client. Every other case falls back to a mailto: link.
                 If (Email.IsEmailBeta(mDT)) And Not oUser.UseDefaultEmailClient(mDT, SharedObjects.Globals.gUsr.RefID, ErrMessage) Then
-                    Dim frmNewMail As New EmailFormsLibrary.Forms.frmMain(sEmail, EmailLibrary.Email.EmailProviders.SendInMail,
+                    Dim frmNewMail As New EmailFormsLibrary.Forms.frmMain(sEmail, EmailLibrary.Email.EmailProviders.SendGrid,
                                                        mDT)
                     frmNewMail.Show()
                 Else

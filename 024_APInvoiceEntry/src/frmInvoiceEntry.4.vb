@@ -185,7 +185,7 @@ Partial Public Class frmInvoiceEntry
         Dim sw As Stopwatch = Stopwatch.StartNew()
         Try
 
-            Return GetBMComboBoxItemsTHREADSAFE(cboPaymentMethods).Any(
+            Return GetBMComboBoxItemsTHREADSAFE(cboPaymentMethods).Cast(Of ListItem).Any(
                     Function(item As ListItem)
                         ' An item whose value cannot convert to PaymentTypes throws here, and the
                         ' error is logged as a fault and rethrown.

@@ -2592,7 +2592,7 @@ Partial Public Class frmInvoiceEntry
         Me.uDocs.Name = "uDocs"
         Me.uDocs.Size = New System.Drawing.Size(561, 89)
         Me.uDocs.TabIndex = 136
-        Me.uDocs.ToolbarLocation = CaliberDocuments.ucDocuments.Locations.HORIZONTAL
+        Me.uDocs.ToolbarLocation = CaliberDocuments.ucDocuments.Locations.Top
         '
         'ImageCollection1
         '

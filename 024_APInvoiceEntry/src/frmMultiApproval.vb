@@ -232,7 +232,7 @@ Public Class frmMultiApproval
                 wfa.ItemID = mInvoice.InvoiceID
                 wfa.ItemType = AlmeVo.Enums.WorkFlowItemTypes.Invoice
                 wfa.PersonID = SharedObjects.Globals.gUsr.RefID
-                wfa.PersonType = Common_Objects.WorkFlowAction.PersonTypes.User
+                wfa.PersonType = Common_Objects.WorkFlowAction.PersonTypes.Employee
                 ' Any approver type other than AP or Manager is named "Board" in the note.
                 wfa.Notes = SharedObjects.Globals.gUsr.DisplayFL & " overrode all remaining " & IIf(mApproverType = APClasses.Approval.ApproverTypes.AP, "AP", IIf(mApproverType = APClasses.Approval.ApproverTypes.Manager, "Manager", "Board")) & " approvals."
                 mInvoice.NewWorkFlowActions.Add(wfa)
@@ -290,7 +290,7 @@ Public Class frmMultiApproval
                 wfa.ItemID = mInvoice.InvoiceID
                 wfa.ItemType = AlmeVo.Enums.WorkFlowItemTypes.Invoice
                 wfa.PersonID = SharedObjects.Globals.gUsr.RefID
-                wfa.PersonType = Common_Objects.WorkFlowAction.PersonTypes.User
+                wfa.PersonType = Common_Objects.WorkFlowAction.PersonTypes.Employee
                 wfa.Notes = SharedObjects.Globals.gUsr.DisplayFL & " was " & IIf(mApproverType = APClasses.Approval.ApproverTypes.AP, "AP", IIf(mApproverType = APClasses.Approval.ApproverTypes.Manager, "Manager", "Board")) & " approver " & msg & "."
                 mInvoice.NewWorkFlowActions.Add(wfa)
 
@@ -357,7 +357,7 @@ Public Class frmMultiApproval
                     wfa.ItemID = mInvoice.InvoiceID
                     wfa.ItemType = AlmeVo.Enums.WorkFlowItemTypes.Invoice
                     wfa.PersonID = SharedObjects.Globals.gUsr.RefID
-                    wfa.PersonType = Common_Objects.WorkFlowAction.PersonTypes.User
+                    wfa.PersonType = Common_Objects.WorkFlowAction.PersonTypes.Employee
                     If Appr.ApproverID = SharedObjects.Globals.gUsr.RefID And Appr.ApproverRefType = AlmeVo.Enums.UserTypes.User Then
                         wfa.Notes = SharedObjects.Globals.gUsr.DisplayFL & " unapproved a previous " & IIf(mApproverType = APClasses.Approval.ApproverTypes.AP, "AP", IIf(mApproverType = APClasses.Approval.ApproverTypes.Manager, "Manager", "Board")) & " approval."
                     Else

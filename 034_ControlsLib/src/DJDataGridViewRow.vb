@@ -20,6 +20,13 @@ Public Class DJDataGridViewRow
         End Try
     End Sub
 
+    ''' <summary>The row's cell values given one by one: the same as CreateCells(obj, {obj2, more...}).</summary>
+    Public Sub CreateCells(ByVal obj As Object, ByVal obj2 As Object, ByVal ParamArray more() As Object)
+        Dim values As New List(Of Object) From {obj2}
+        values.AddRange(more)
+        CreateCells(obj, values.ToArray())
+    End Sub
+
     Public Property TagDR() As Object
         Get
             Return mTag2

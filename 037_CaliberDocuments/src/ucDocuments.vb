@@ -271,6 +271,18 @@ Public Class ucDocuments
         If held IsNot Nothing AndAlso Not held.Contains(doc) Then held.Add(doc)
     End Sub
 
+    ''' <summary>
+    ''' Shows a document the caller made for the given object (an invoice's generated PDF, a dropped
+    ''' file) as a row, and holds it in the object's Documents once, so the object's Save writes it.
+    ''' </summary>
+    Public Sub AddDocument(ByVal doc As Document, ByVal owner As Object)
+        Dim held As IList = TryCast(owner.Documents, IList)
+        If held IsNot Nothing AndAlso Not held.Contains(doc) Then held.Add(doc)
+        Dim dgr As New DJDataGridViewRow
+        dgr.Tag = doc
+        CreateDGRow_THREADSAFE(dgDocs, dgr, New Object() {doc.DocTitle, doc.DocType, doc.DocSize, IIf(doc.UploadDate <= dNull(Nothing), "<not uploaded yet>", doc.UploadDate), doc.AddedBy, doc.DisplayOnWeb})
+    End Sub
+
     Private Sub bwLoad_RunWorkerCompleted(sender As System.Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwLoad.RunWorkerCompleted
         Dim obj As Object = e.Result
         ' colWeb is hidden first, then shown for a Client whose MainModule is not CaliberFHA.

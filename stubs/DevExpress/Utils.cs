@@ -17,6 +17,8 @@ namespace DevExpress.Utils
     public enum WordWrap { Default = 0, Wrap = 1, NoWrap = 2 }
     public enum Trimming { Default = 0, None, Character, Word, EllipsisCharacter, EllipsisWord, EllipsisPath }
     public enum FormatType { None = 0, Numeric = 1, DateTime = 2, Custom = 3 }
+    /// <summary>Where a group's header buttons stand beside its caption.</summary>
+    public enum GroupElementLocation { Default = 0, BeforeText, AfterText }
 
     /// <summary>Text layout options of an appearance.</summary>
     public class TextOptions

@@ -443,6 +443,9 @@ namespace DevExpress.XtraBars
         protected override void OnClick(ItemClickEventArgs e) => Checked = !Checked;
     }
 
+    /// <summary>A caption that heads a group of items in a menu or bar (shown as a static label).</summary>
+    public class BarHeaderItem : BarStaticItem { }
+
     /// <summary>How a static item sizes itself in its bar.</summary>
     public enum BarStaticItemSize { None, Content, Spring }
 

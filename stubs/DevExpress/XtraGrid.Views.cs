@@ -1417,6 +1417,12 @@ namespace DevExpress.XtraGrid.Views.Layout
         public LayoutView() { }
         public LayoutView(GridControl grid) : base(grid) { }
     }
+
+    /// <summary>The card template of a layout view: a layout group with header buttons.</summary>
+    public class LayoutViewCard : XtraLayout.LayoutControlGroup
+    {
+        public Utils.GroupElementLocation HeaderButtonsLocation { get; set; }
+    }
 }
 
 namespace DevExpress.XtraGrid.Menu
