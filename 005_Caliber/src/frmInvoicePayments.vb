@@ -483,10 +483,10 @@ Public Class frmInvoicePayments
                                     Case Enums.PaymentTypes.Letter_Of_Credit : objPayment.ManualPayment = True : objPayment.PaymentType1 = Client.PaymentTypeID : boolCheckPayment = True
                                     Case Enums.PaymentTypes.None : objPayment.PaymentType1 = Enums.PaymentTypes.None : boolCheckPayment = True
                                     Case Enums.PaymentTypes.Wire_Overseas : objPayment.ManualPayment = True : objPayment.PaymentType1 = Client.PaymentTypeID : boolCheckPayment = True
-                                    Case Enums.PaymentTypes.Wire_Transfer : objPayment.ManualPayment = True : objPayment.PaymentType1 = Client.PaymentTypeID : boolCheckPayment = True
+                                    Case Enums.PaymentTypes.WireTransfer : objPayment.ManualPayment = True : objPayment.PaymentType1 = Client.PaymentTypeID : boolCheckPayment = True
                                     Case Enums.PaymentTypes.APM_Manual : objPayment.ManualPayment = True : objPayment.PaymentType1 = Client.PaymentTypeID : boolCheckPayment = True
                                     Case Enums.PaymentTypes.Cash : objPayment.ManualPayment = True : objPayment.PaymentType1 = Client.PaymentTypeID : boolCheckPayment = True
-                                    Case Enums.PaymentTypes.Credit_Card, Enums.PaymentTypes.StopPay : boolCheckPayment = True
+                                    Case Enums.PaymentTypes.CreditCard, Enums.PaymentTypes.StopPay : boolCheckPayment = True
                                     Case Enums.PaymentTypes.Crowd_Filed
                                 End Select
 

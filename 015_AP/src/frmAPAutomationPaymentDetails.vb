@@ -149,10 +149,10 @@ Public Class frmAPAutomationPaymentDetails
         _paymentId = paymentId
 
         ' Convert PaymentTypes to string
-        If paymentType = AlmeVo.Enums.PaymentTypes.eVeltalixPayment Then
+        If paymentType = AlmeVo.Enums.PaymentTypes.Veltalix Then
             _paymentType = "Veltalix"
             LoadVeltalixPaymentData()
-        ElseIf paymentType = AlmeVo.Enums.PaymentTypes.eAvidPayment Then
+        ElseIf paymentType = AlmeVo.Enums.PaymentTypes.Avid Then
             _paymentType = "Avid"
             LoadAvidPaymentData()
         Else

@@ -94,7 +94,7 @@ Public Class frmPayment
     Private curPageNumber As Integer = 1
     Dim chkPrinting As New CheckPrinting(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr.RefID)
 
-    Private mPT As Enums.PaymentTypes = Enums.PaymentTypes.Unspecified
+    Private mPT As Enums.PaymentTypes = Enums.PaymentTypes.Undefined
 
     ''' <summary>
     ''' Post-style captions send btnPrint_Click down the posting path without a print dialog.
@@ -115,7 +115,7 @@ Public Class frmPayment
                 btnPrint.Text = "Post"
             Case Enums.PaymentTypes.Cash
                 btnPrint.Text = "Post"
-            Case Enums.PaymentTypes.CashierCheck
+            Case Enums.PaymentTypes.CashiersCheck
                 btnPrint.Text = "Post"
             Case Enums.PaymentTypes.CentralDisbursing
                 btnPrint.Text = "Post"
@@ -123,19 +123,19 @@ Public Class frmPayment
                 btnPrint.Text = "Post"
             Case Enums.PaymentTypes.CreditCard
                 btnPrint.Text = "Post"
-            Case Enums.PaymentTypes.CreditMemo
+            Case Enums.PaymentTypes.CreditMemoApplied
             Case Enums.PaymentTypes.MoneyOrder
                 btnPrint.Text = "Post"
-            Case Enums.PaymentTypes.PrintCheck
+            Case Enums.PaymentTypes.Check
                 btnPrint.Text = "Post"
             Case Enums.PaymentTypes.OnLine
             Case Enums.PaymentTypes.PayPal
                 btnPrint.Text = "Post"
-            Case Enums.PaymentTypes.Wired
+            Case Enums.PaymentTypes.WireTransfer
                 btnPrint.Text = "Post"
-            Case Enums.PaymentTypes.Manual
-            Case Enums.PaymentTypes.Unspecified
-            Case Enums.PaymentTypes.AvidCard, Enums.PaymentTypes.Veltalix
+            Case Enums.PaymentTypes.ManualCheck
+            Case Enums.PaymentTypes.Undefined
+            Case Enums.PaymentTypes.Avid, Enums.PaymentTypes.Veltalix
                 btnPrint.Text = AP_PAYMENT_TYPES_BUTTON_TEXT
         End Select
 
@@ -312,7 +312,7 @@ Public Class frmPayment
 
                     mCheckNumber = "Cash"
 
-                Case Enums.PaymentTypes.CashierCheck
+                Case Enums.PaymentTypes.CashiersCheck
 
                     mCheckNumber = "Cashier Check"
 
@@ -327,11 +327,11 @@ Public Class frmPayment
 
                     mCheckNumber = "Credit Card"
 
-                Case Enums.PaymentTypes.CreditMemo
+                Case Enums.PaymentTypes.CreditMemoApplied
 
                     mCheckNumber = "Credit Memo Applied"
 
-                Case Enums.PaymentTypes.Manual
+                Case Enums.PaymentTypes.ManualCheck
 
                     Dim val As String = CheckNumberSTR
                     Dim formattedVal As String = ""
@@ -359,7 +359,7 @@ Public Class frmPayment
 
                     mCheckNumber = "PayPal"
 
-                Case Enums.PaymentTypes.PrintCheck
+                Case Enums.PaymentTypes.Check
 
                     ' Pads the number already held. After posting it is replaced by
                     ' PostedCheckNumber.
@@ -375,12 +375,12 @@ Public Class frmPayment
 
                     mCheckNumber = formattedVal
 
-                Case Enums.PaymentTypes.Wired
+                Case Enums.PaymentTypes.WireTransfer
 
                     mCheckNumber = "Wire Transfer"
 
                 ' These types post with both Printed and Manual False.
-                Case Enums.PaymentTypes.AvidCard, Enums.PaymentTypes.Veltalix
+                Case Enums.PaymentTypes.Avid, Enums.PaymentTypes.Veltalix
                     Print = False
                     bPrinted = False
             End Select
@@ -392,7 +392,7 @@ Public Class frmPayment
                 Return False
             End If
 
-            If pt = Enums.PaymentTypes.PrintCheck OrElse pt = Enums.PaymentTypes.Veltalix OrElse pt = Enums.PaymentTypes.AvidCard Then
+            If pt = Enums.PaymentTypes.Check OrElse pt = Enums.PaymentTypes.Veltalix OrElse pt = Enums.PaymentTypes.Avid Then
                 mCheckNumber = curPayment.PostedCheckNumber
             End If
 
@@ -720,7 +720,7 @@ Public Class frmPayment
                     chkNumber = "API"
                 Case Enums.PaymentTypes.Cash
                     chkNumber = "Cash"
-                Case Enums.PaymentTypes.CashierCheck
+                Case Enums.PaymentTypes.CashiersCheck
                     chkNumber = "Cashier Check"
                 Case Enums.PaymentTypes.CentralDisbursing
                     chkNumber = "Central Disbursing"
@@ -732,11 +732,11 @@ Public Class frmPayment
                     chkNumber = "Money Order"
                 Case Enums.PaymentTypes.PayPal
                     chkNumber = "PayPal"
-                Case Enums.PaymentTypes.Wired
+                Case Enums.PaymentTypes.WireTransfer
                     chkNumber = "Wire Transfer"
                 Case Enums.PaymentTypes.Veltalix
                     chkNumber = "Veltalix"
-                Case Enums.PaymentTypes.AvidCard
+                Case Enums.PaymentTypes.Avid
                     chkNumber = "Avid"
             End Select
             Dim erMsg As String = ""
@@ -822,7 +822,7 @@ Public Class frmPayment
     ''' before the payment is built. Grid amounts are copied onto the line items just before the
     ''' payment save.
     ''' </summary>
-    Private Function PostPayment(ByVal bPrinted As Boolean, Optional ByVal Manual As Boolean = False, Optional ByVal PT As Enums.PaymentTypes = Enums.PaymentTypes.Unspecified) As Boolean
+    Private Function PostPayment(ByVal bPrinted As Boolean, Optional ByVal Manual As Boolean = False, Optional ByVal PT As Enums.PaymentTypes = Enums.PaymentTypes.Undefined) As Boolean
 
         If Not IsNetPaymentAmountFromGridValid() Then
             Return False
@@ -836,7 +836,7 @@ Public Class frmPayment
         End With
 
         ' A printed check is never saved as manual, whatever the caller passed.
-        If PT = Enums.PaymentTypes.PrintCheck Then Manual = False
+        If PT = Enums.PaymentTypes.Check Then Manual = False
 
         curPayment = New Payment(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr.RefID, Manual, PT)
         ' The payee is loaded only on first post and reused after that.

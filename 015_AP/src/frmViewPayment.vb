@@ -138,7 +138,7 @@ Public Class frmViewPayment
                     ' stop-payment buttons stay hidden.
                     If (mbBankIsELMENIA Or mbBankIsTALBERO Or mbBankIsBIS Or mbBankIsBIS2) And (
                             curPayment.PaymentType1 = Enums.PaymentTypes.Check Or
-                            curPayment.PaymentType1 = Enums.PaymentTypes.Manual Or
+                            curPayment.PaymentType1 = Enums.PaymentTypes.ManualCheck Or
                             curPayment.PaymentType1 = Enums.PaymentTypes.CAB_Bill_Pay
                         ) Then
                         bwCheckAvailable = New ComponentModel.BackgroundWorker
@@ -865,9 +865,9 @@ Public Class frmViewPayment
                     bIsOnLinePayment = True
                 Case Enums.PaymentTypes.PaperSignature
                     bIsOnLinePayment = True
-                Case Enums.PaymentTypes.Manual
+                Case Enums.PaymentTypes.ManualCheck
                     bIsOnLinePayment = False
-                Case Enums.PaymentTypes.Wire
+                Case Enums.PaymentTypes.WireTransfer
                     bIsOnLinePayment = True
                 Case Enums.PaymentTypes.ICCard
                     bIsOnLinePayment = True

@@ -29,7 +29,7 @@ Public Class TypeConverter
     Public Shared Function ConvertedPayment(oPayment As APCentralDisbursementPaymentABS, iUserID As Integer, sPassword As String) As APClasses.Payment
         Dim oReturn As Payment
         Dim oUserConnection As UserConnectionABS = New UserConnection(Globals.DT.ConnectionString, Globals.DT.URL, iUserID, sPassword)
-        Dim oConvertedPayment As New Payment(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, iUserID, False, AlmeVo.Enums.PaymentTypes.CentralDisbursementPayment)
+        Dim oConvertedPayment As New Payment(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, iUserID, False, AlmeVo.Enums.PaymentTypes.CentralDisbursing)
         Dim oLFB As New LoadFunctionsBusiness(oUserConnection)
         Dim oHelper As ErrorHelperABS = New ErrorHelperABS
 

@@ -98,7 +98,7 @@ Partial Public Class frmInvoiceEntry
             cboPaymentMethods.Items.Clear()
 
             If cboBankGLAccounts.SelectedItem IsNot Nothing AndAlso xNullFunctions.iNull(DirectCast(cboBankGLAccounts.SelectedItem, ListItem).Tag2, 0, True) = Enums.AdvancedIntegrationBanks.DalviTec Then
-                Dim mp As ListItem = New ListItem("Mutual Pay", Enums.PaymentTypes.MutualPayment)
+                Dim mp As ListItem = New ListItem("Mutual Pay", Enums.PaymentTypes.MutualPay)
                 AddObjectToComboBox_THREADSAFE(cboPaymentMethods, mp)
                 ' Mutual Pay is added first and preselected when the bank's Tag2 marks it as a
                 ' DalviTec account. In the vendor branch this selection is replaced,
@@ -113,7 +113,7 @@ Partial Public Class frmInvoiceEntry
 
             ' Central Disbursing is offered only when the selected client is flagged for it.
             If cboClients.SelectedItem IsNot Nothing AndAlso DirectCast(cboClients.SelectedItem, InvoiceClient).CentralDisbursing Then
-                Dim cdpt As ListItem = New ListItem("Central Disbursing", Enums.PaymentTypes.CentralDisbursement)
+                Dim cdpt As ListItem = New ListItem("Central Disbursing", Enums.PaymentTypes.CentralDisbursing)
                 AddObjectToComboBox_THREADSAFE(cboPaymentMethods, cdpt)
             End If
 
@@ -243,7 +243,7 @@ Partial Public Class frmInvoiceEntry
                             whichToSelect = i
                         End If
 
-                        If DirectCast(AllAvoidFlagsTBD(i), ListItem).Value = Enums.PaymentTypes.MutualPayment Then
+                        If DirectCast(AllAvoidFlagsTBD(i), ListItem).Value = Enums.PaymentTypes.MutualPay Then
                             whichToSelect = i
                         End If
                     Next
@@ -268,7 +268,7 @@ Partial Public Class frmInvoiceEntry
                 AddObjectToComboBox_THREADSAFE(cboPaymentMethods, liPayType)
 
                 If cboBankGLAccounts.SelectedItem IsNot Nothing AndAlso xNullFunctions.iNull(DirectCast(cboBankGLAccounts.SelectedItem, ListItem).Tag2, 0, True) = Enums.AdvancedIntegrationBanks.DalviTec Then
-                    Dim mp As ListItem = New ListItem("Mutual Pay", Enums.PaymentTypes.MutualPayment)
+                    Dim mp As ListItem = New ListItem("Mutual Pay", Enums.PaymentTypes.MutualPay)
                     AddObjectToComboBox_THREADSAFE(cboPaymentMethods, mp)
                     cboPaymentMethods.SelectedItem = mp
                 End If
@@ -287,7 +287,7 @@ Partial Public Class frmInvoiceEntry
                 AddObjectToComboBox_THREADSAFE(cboPaymentMethods, liPayType)
 
                 If cboBankGLAccounts.SelectedItem IsNot Nothing AndAlso xNullFunctions.iNull(DirectCast(cboBankGLAccounts.SelectedItem, ListItem).Tag2, 0, True) = Enums.AdvancedIntegrationBanks.DalviTec Then
-                    Dim mp As ListItem = New ListItem("Mutual Pay", Enums.PaymentTypes.MutualPayment)
+                    Dim mp As ListItem = New ListItem("Mutual Pay", Enums.PaymentTypes.MutualPay)
                     AddObjectToComboBox_THREADSAFE(cboPaymentMethods, mp)
                     cboPaymentMethods.SelectedItem = mp
                 End If
@@ -303,7 +303,7 @@ Partial Public Class frmInvoiceEntry
                 AddObjectToComboBox_THREADSAFE(cboPaymentMethods, liPayType)
 
                 If cboBankGLAccounts.SelectedItem IsNot Nothing AndAlso xNullFunctions.iNull(DirectCast(cboBankGLAccounts.SelectedItem, ListItem).Tag2, 0, True) = Enums.AdvancedIntegrationBanks.DalviTec Then
-                    Dim mp As ListItem = New ListItem("Mutual Pay", Enums.PaymentTypes.MutualPayment)
+                    Dim mp As ListItem = New ListItem("Mutual Pay", Enums.PaymentTypes.MutualPay)
                     AddObjectToComboBox_THREADSAFE(cboPaymentMethods, mp)
                     cboPaymentMethods.SelectedItem = mp
                 End If

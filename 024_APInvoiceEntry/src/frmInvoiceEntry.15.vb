@@ -326,11 +326,11 @@ Partial Public Class frmInvoiceEntry
                             ' On cash basis the memo is dated from the Ready To Pay picker.
                             ' Otherwise it uses the posting date picker.
                             If Not py.LoadSilent(chkNum, IIf(curInvoice.APBasis = Enums.AccountingBasis.Cash, GetDTPValue_THREADSAFE(dtpReadyToPay), GetDTPValue_THREADSAFE(dtpPostingDate)), erMsg) Then Return False
-                            If Not py.PrintPaymentSilent(chkNum, Enums.PaymentTypes.MEMO, erMsg) Then Return False
+                            If Not py.PrintPaymentSilent(chkNum, Enums.PaymentTypes.CreditMemoApplied, erMsg) Then Return False
                             py.Dispose()
                             ' The memo payment is added to curInvoice.Payments in memory so the
                             ' invoice reflects it before it is reloaded.
-                            Dim memoPE As New Payment(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr.RefID, False, Enums.PaymentTypes.MEMO)
+                            Dim memoPE As New Payment(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr.RefID, False, Enums.PaymentTypes.CreditMemoApplied)
                             memoPE.Amount = curInvoice.Amount
                             curInvoice.Payments.Add(memoPE)
                             bReloadInvoice = True

@@ -256,7 +256,7 @@ Partial Public Class frmInvoiceEntry
 	Private Function IsOnlineOrManualPaymentMethod() As Boolean
 		' A missing selection short-circuits to False. Any selected item that is not a
 		' Common_Objects.ListItem makes the CType throw.
-		Return (cboPaymentMethods.SelectedItem IsNot Nothing) AndAlso (CType(GetComboSelectedItemTHREADSAFE(cboPaymentMethods), Common_Objects.ListItem).Value = PaymentTypes.ManualPayment OrElse CType(GetComboSelectedItemTHREADSAFE(cboPaymentMethods), Common_Objects.ListItem).Value = PaymentTypes.OnlinePayment)
+		Return (cboPaymentMethods.SelectedItem IsNot Nothing) AndAlso (CType(GetComboSelectedItemTHREADSAFE(cboPaymentMethods), Common_Objects.ListItem).Value = PaymentTypes.ManualCheck OrElse CType(GetComboSelectedItemTHREADSAFE(cboPaymentMethods), Common_Objects.ListItem).Value = PaymentTypes.Online)
 	End Function
 #End Region
 End Class

@@ -161,7 +161,7 @@ Partial Public Class frmInvoiceEntry
 
             ' Manual and OnLine payment types are refused at this point. The earlier checks only
             ' require that some method is selected and that it is not the manually added type.
-            If Not (cboPaymentMethods.SelectedItem Is Nothing) AndAlso ((CType(cboPaymentMethods.SelectedItem, ListItem).Value = PaymentTypes.Manual) Or (CType(cboPaymentMethods.SelectedItem, ListItem).Value = PaymentTypes.OnLine)) Then
+            If Not (cboPaymentMethods.SelectedItem Is Nothing) AndAlso ((CType(cboPaymentMethods.SelectedItem, ListItem).Value = PaymentTypes.ManualCheck) Or (CType(cboPaymentMethods.SelectedItem, ListItem).Value = PaymentTypes.OnLine)) Then
                 MessageBox_THREADSAFE(Me, "Checks cannot be printed on invoices that are manual or on-line.", gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
                 FsThemeFix()

@@ -29,7 +29,7 @@ Partial Public Class frmInvoiceEntry
                 Dim ErrMsg As String = ""
                 Dim dtSelectedDate As Date = Today
                 Dim sResult As String = ""
-                Dim reason As New AP.frmReason(AP.frmReason.ReasonCodes.VoidInvoice, Me.curInvoice.APBasis)
+                Dim reason As New APVBCheckPrinting.frmReason(APVBCheckPrinting.frmReason.ReasonCodes.InvoiceVoid, Me.curInvoice.APBasis)
                 ' The button stays disabled while the void runs. The inner Finally turns it back
                 ' on on every exit from the inner Try.
                 bbiVoidInvoice.Enabled = False

@@ -233,7 +233,7 @@ Partial Public Class frmInvoiceEntry
                         ' Other values simply match neither ACH nor Wire.
                         Dim paymentType As Enums.PaymentTypes = CType(li.Value, Enums.PaymentTypes)
                         Dim isACHorWire As Boolean = (paymentType = Enums.PaymentTypes.ACH OrElse
-                                                      paymentType = Enums.PaymentTypes.Wire)
+                                                      paymentType = Enums.PaymentTypes.WireTransfer)
                         Dim isFullyPaid As Boolean = curInvoice.IsFullyPaid()
 
                         ' Show link only if invoice is fully paid AND payment method is ACH/Wire

@@ -23,7 +23,7 @@ Partial Public Class frmInvoiceEntry
         Dim selectedItem As Common_Objects.ListItem = TryCast(GetComboSelectedItemTHREADSAFE(cboPaymentMethods), Common_Objects.ListItem)
         If selectedItem IsNot Nothing Then
             Dim paymentType As AlmeVo.Enums.PaymentTypes = CType(selectedItem.Value, AlmeVo.Enums.PaymentTypes)
-            If paymentType = AlmeVo.Enums.PaymentTypes.Manual Or paymentType = AlmeVo.Enums.PaymentTypes.OnLine Then
+            If paymentType = AlmeVo.Enums.PaymentTypes.ManualCheck Or paymentType = AlmeVo.Enums.PaymentTypes.OnLine Then
                 Common_Objects.Globals.MessageBox_THREADSAFE(Me, "Manual or On-Line payments can not be placed into On Hold status.", AlmeVo.Globals.gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 e.Cancel = True
                 FsThemeFix()

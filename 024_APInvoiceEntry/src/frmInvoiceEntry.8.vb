@@ -107,7 +107,7 @@ Partial Public Class frmInvoiceEntry
         If li IsNot Nothing Then
             ' A NotSet payment method stays enabled even on hold or rejection, so a method can
             ' still be picked.
-            SetControlEnable_THREADSAFE(cboPaymentMethods, CBool((bEnabled And Not bOnHold And Not bRejected) Or li.Value = AlmeVo.Enums.PaymentTypes.NotSet))
+            SetControlEnable_THREADSAFE(cboPaymentMethods, CBool((bEnabled And Not bOnHold And Not bRejected) Or li.Value = AlmeVo.Enums.PaymentTypes.Undefined))
         End If
     End Sub
 

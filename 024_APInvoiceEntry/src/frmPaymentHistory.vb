@@ -168,7 +168,7 @@ Public Class frmPaymentHistory
                 If PaymentObj.ClientID = -1 Then
                     bNeedToSaveInvoice = False
 
-                    Dim frm As New AP.frmCDViewPayment(Globals.DT)
+                    Dim frm As New APVBCheckPrinting.frmCDViewPayment(Globals.DT, SharedObjects.Globals.gUsr)
                     bNeedToSaveInvoice = False
                     frm.Payment = CType(dgMain.SelectedRows(0).Tag, APClasses.Payment)
                     frm.LoadPayment(PaymentObj.PaymentID)

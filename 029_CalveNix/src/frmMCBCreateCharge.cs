@@ -38,7 +38,7 @@ public partial class frmMCBCreateCharge : DevExpress.XtraEditors.XtraForm
         this.charge = charge;
         // A saved charge stays editable only while its status is Created. Otherwise the form opens
         // read-only and Save is hidden.
-        _isEditable = charge.Status == MCBChargeStatus.Created;
+        _isEditable = charge.Status == MCBChargeStatus.PendingReview;
 
         Text = "Charge Details";
     }

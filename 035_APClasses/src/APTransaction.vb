@@ -896,7 +896,7 @@ Public Class APTransaction
                             Select Case mPayment.PaymentType1
                                 Case AlmeVo.Enums.PaymentTypes.ACH
                                     .Desc &= ", ACH"
-                                Case AlmeVo.Enums.PaymentTypes.APIAchPayment
+                                Case AlmeVo.Enums.PaymentTypes.API
                                     .Desc &= ", API Payment"
                                 Case AlmeVo.Enums.PaymentTypes.Cash
                                     .Desc &= ", Cash"
@@ -975,7 +975,7 @@ Public Class APTransaction
 
                                         Case AlmeVo.Enums.PaymentTypes.ACH
                                             Description &= "ACH"
-                                        Case AlmeVo.Enums.PaymentTypes.APIAchPayment
+                                        Case AlmeVo.Enums.PaymentTypes.API
                                             Description &= "API Payment"
                                         Case AlmeVo.Enums.PaymentTypes.Cash
                                             Description &= "Cash"
@@ -1085,7 +1085,7 @@ Public Class APTransaction
 
                                             Case AlmeVo.Enums.PaymentTypes.ACH
                                                 .Description &= ", ACH"
-                                            Case AlmeVo.Enums.PaymentTypes.APIAchPayment
+                                            Case AlmeVo.Enums.PaymentTypes.API
                                                 .Description &= ", API Payment"
                                             Case AlmeVo.Enums.PaymentTypes.Cash
                                                 .Description &= ", Cash"
@@ -1149,7 +1149,7 @@ Public Class APTransaction
 
                                     Case AlmeVo.Enums.PaymentTypes.ACH
                                         gl.Description &= ", ACH"
-                                    Case AlmeVo.Enums.PaymentTypes.APIAchPayment
+                                    Case AlmeVo.Enums.PaymentTypes.API
                                         gl.Description &= ", API Payment"
                                     Case AlmeVo.Enums.PaymentTypes.Cash
                                         gl.Description &= ", Cash"
@@ -1286,7 +1286,7 @@ Public Class APTransaction
 
                     Case AlmeVo.Enums.PaymentTypes.ACH
                         sDesc = ", ACH"
-                    Case AlmeVo.Enums.PaymentTypes.APIAchPayment
+                    Case AlmeVo.Enums.PaymentTypes.API
                         sDesc = ", API Payment"
                     Case AlmeVo.Enums.PaymentTypes.Cash
                         sDesc = ", Cash"
@@ -1296,7 +1296,7 @@ Public Class APTransaction
                         sDesc = ", Check #: " & mPayment.PostedCheckNumber.ToString
                     Case AlmeVo.Enums.PaymentTypes.CreditCard
                         sDesc = ", Credit Card"
-                    Case AlmeVo.Enums.PaymentTypes.CreditMemo
+                    Case AlmeVo.Enums.PaymentTypes.CreditMemoApplied
                         sDesc = ", Credit Memo Applied"
                     Case AlmeVo.Enums.PaymentTypes.ManualCheck
                         ' Manual checks are described here without the check number, unlike the

@@ -529,7 +529,7 @@ Partial Public Class Payment
       ' For consistency - Paymenttype was set to '-1' for manual w/ new series or '-2' for manual w/ existing series
       ' While it seemed ok for ManualNewSeries (-1), it did not match client number series number for
       ' manual w/ existing series (-2).
-      If mPaymentType = Enums.PaymentTypes.ManualNewSeries Then
+      If mPaymentType = Enums.PaymentTypes.ManualCheck Then
         ' Set before LoadDBParams so @Manual carries it. For ManualExistingSeries this sets
         ' False, even when the row constructor set True from a CheckNumberSeries of -2.
         mManual = True

@@ -6,8 +6,7 @@ Public Module EnumExtensions
 	Public Function GetValueFromCustomAttribute(value As [Enum], Optional attributeName As String = Nothing) As String
 		' Flag combinations or undefined values produce names with no matching field, e.g. "A, B"
 		' or "3", so they return Nothing.
-		' Where several names share the value (aliases), the one that carries the attribute is read.
-		Dim field = value.[GetType]().GetFields(Reflection.BindingFlags.Public Or Reflection.BindingFlags.Static).Where(Function(f) f.GetValue(Nothing).Equals(value)).OrderByDescending(Function(f) System.Attribute.IsDefined(f, GetType(CustomAttribute))).FirstOrDefault()
+		Dim field = value.[GetType]().GetField(value.ToString())
 		If field Is Nothing Then
 			Return Nothing
 		End If

@@ -1733,8 +1733,6 @@ Public Class Enums
         <Description("Ready to Post")> ReadyToPost
         Posted
         Cancelled
-        ' The billing files (029) name a charge not yet reviewed so.
-        Created = PendingReview
     End Enum
 
 
@@ -1923,6 +1921,7 @@ Public Class Enums
         Pending = [New]
         StateNew = [New]
         NewState = [New]
+        Clean = NoChange ' the name the desktop Notes control (054) gives it
         NewObject = [New]
         csAdd = [New]
         StateDirty = Modified
@@ -2267,24 +2266,12 @@ Public Class Enums
         <Custom(PAYMENT_TYPE_AP_VALUE, "1024")> Avid = -10
         FrontEndEDI = -11
         ' Names the AP classes (035, 073) use that no member above stands for.
-        APIAchPayment = API
-        CreditMemo = CreditMemoApplied
-        ManualNewSeries = ManualCheck
         ManualExistingSeries = -2
         Undefined = -12
         PostingBatchCheck = -13
         CreditMemoSelection = -14
         FundsTransfer = -15
-        Unspecified = Undefined
         ' Names the AP payment forms (015) use that no member above stands for.
-        CashierCheck = CashiersCheck
-        PrintCheck = Check
-        Wired = WireTransfer
-        Wire = WireTransfer
-        Manual = ManualCheck
-        AvidCard = Avid
-        eAvidPayment = Avid
-        eVeltalixPayment = Veltalix
         OnlineCheck = -16
         OnlineEFT = -17
         PaperDraft = -18
@@ -2294,28 +2281,14 @@ Public Class Enums
         PayLine = -22
         CaliPay = -23
         CAB_Bill_Pay = -24
-        ' Names the AP check-printing part (053) uses: those that name a member above are joined to it.
-        CheckOnLine = Online
-        DirectDeposit = ACH
-        ElectronicTransfer = API
-        Cashiers_Check = CashiersCheck
-        Credit_Card = CreditCard
-        Money_Order = MoneyOrder
-        Wire_Transfer = WireTransfer
-        CentralDisbursementPayment = CentralDisbursing ' the name central disbursing (022) gives it
+        ' Names the AP check-printing part (053) uses.
         Batch = -40
         Blank = -41
         MiscCharge = -42
         VirtualCard = -43
         RecurringCheck = -44
         Other = -45
-        ' Names the invoice entry part (024) uses: those that name a member above are joined to it.
-        CentralDisbursement = CentralDisbursing
-        MEMO = CreditMemoApplied
-        ManualPayment = ManualCheck
-        MutualPayment = MutualPay
-        NotSet = Undefined
-        OnlinePayment = Online
+        ' Names the invoice entry part (024) uses.
         ACH_Rejected = -46
         AdvancedPurchase = -47
         Escrow = -48

@@ -194,6 +194,11 @@ Imports AlmeVo
 		mRefID = rID
 		mUserType = uType
 	End Sub
+	''' <summary>A user known by id and type only (no sign-in details), as the desktop Notes control (054) makes one.</summary>
+	Public Sub New(ByVal rID As Integer, ByVal uType As Enums.UserTypes)
+		mRefID = rID
+		mUserType = uType
+	End Sub
 
 	' Deserialization constructor.
 	Public Sub New(ByVal info As SerializationInfo, ByVal ctxt As StreamingContext)

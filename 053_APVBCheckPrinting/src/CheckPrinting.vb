@@ -665,26 +665,26 @@ Public Class CheckPrinting
                 CheckNumber = ""
             Case Enums.PaymentTypes.Blank
                 CheckNumber = ""
-            Case Enums.PaymentTypes.CreditMemo
+            Case Enums.PaymentTypes.CreditMemoApplied
                 CheckNumber = "Credit Memo Applied"
             Case Enums.PaymentTypes.Check
-            Case Enums.PaymentTypes.CheckOnLine
+            Case Enums.PaymentTypes.Online
                 CheckNumber = "On-Line"
-            Case Enums.PaymentTypes.DirectDeposit
+            Case Enums.PaymentTypes.ACH
                 CheckNumber = "ACH"
-            Case Enums.PaymentTypes.ElectronicTransfer
+            Case Enums.PaymentTypes.API
                 CheckNumber = "API"
             Case Enums.PaymentTypes.Cash
                 CheckNumber = "Cash"
-            Case Enums.PaymentTypes.Cashiers_Check
+            Case Enums.PaymentTypes.CashiersCheck
                 CheckNumber = "Cashiers Check"
-            Case Enums.PaymentTypes.Credit_Card
+            Case Enums.PaymentTypes.CreditCard
                 CheckNumber = "Credit Card"
-            Case Enums.PaymentTypes.Money_Order
+            Case Enums.PaymentTypes.MoneyOrder
                 CheckNumber = "Money Order"
             Case Enums.PaymentTypes.PayPal
                 CheckNumber = "PayPal"
-            Case Enums.PaymentTypes.Wire_Transfer
+            Case Enums.PaymentTypes.WireTransfer
                 CheckNumber = "Wire Transfer"
         End Select
 

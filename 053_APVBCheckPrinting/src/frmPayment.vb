@@ -107,7 +107,7 @@ Public Class frmPayment
                 btnPrint.Text = "Post"
             Case Enums.PaymentTypes.Cash
                 btnPrint.Text = "Post"
-            Case Enums.PaymentTypes.CashierCheck
+            Case Enums.PaymentTypes.CashiersCheck
                 btnPrint.Text = "Post"
             Case Enums.PaymentTypes.MiscCharge
                 btnPrint.Text = "Post"
@@ -121,7 +121,7 @@ Public Class frmPayment
                 btnPrint.Text = "Post"
             Case Enums.PaymentTypes.RecurringCheck
                 btnPrint.Text = "Post"
-            Case Enums.PaymentTypes.Wire
+            Case Enums.PaymentTypes.WireTransfer
                 btnPrint.Text = "Post"
         End Select
 
@@ -166,7 +166,7 @@ Public Class frmPayment
                 btnPrint.Text = "Post"
             Case Enums.PaymentTypes.Cash
                 btnPrint.Text = "Post"
-            Case Enums.PaymentTypes.CashierCheck
+            Case Enums.PaymentTypes.CashiersCheck
                 btnPrint.Text = "Post"
             Case Enums.PaymentTypes.MiscCharge
                 btnPrint.Text = "Post"
@@ -180,7 +180,7 @@ Public Class frmPayment
                 btnPrint.Text = "Post"
             Case Enums.PaymentTypes.RecurringCheck
                 btnPrint.Text = "Post"
-            Case Enums.PaymentTypes.Wire
+            Case Enums.PaymentTypes.WireTransfer
                 btnPrint.Text = "Post"
         End Select
 
@@ -304,7 +304,7 @@ Public Class frmPayment
                     Me.mCheckNumber = "API"
                 Case Enums.PaymentTypes.Cash
                     Me.mCheckNumber = "Cash"
-                Case Enums.PaymentTypes.CashierCheck
+                Case Enums.PaymentTypes.CashiersCheck
                     Me.mCheckNumber = "Cashier Check"
                 Case Enums.PaymentTypes.MiscCharge
                     Me.mCheckNumber = ""
@@ -343,7 +343,7 @@ Public Class frmPayment
                         CheckNumSTR = strCheckNumber.ToString
                     End If
                     Me.mCheckNumber = CheckNumSTR
-                Case Enums.PaymentTypes.Wire
+                Case Enums.PaymentTypes.WireTransfer
                     Me.mCheckNumber = "Wire Transfer"
                 Case Enums.PaymentTypes.Other
                     'Do nothing
@@ -647,7 +647,7 @@ Public Class frmPayment
                     bMarked = True
                 Case Enums.PaymentTypes.Cash
                     bMarked = True
-                Case Enums.PaymentTypes.CashierCheck
+                Case Enums.PaymentTypes.CashiersCheck
                     bMarked = True
                 Case Enums.PaymentTypes.MiscCharge
                     bMarked = True
@@ -661,7 +661,7 @@ Public Class frmPayment
                     bMarked = True
                 Case Enums.PaymentTypes.RecurringCheck
                     bMarked = True
-                Case Enums.PaymentTypes.Wire
+                Case Enums.PaymentTypes.WireTransfer
                     bMarked = True
             End Select
         End If
@@ -682,7 +682,7 @@ Public Class frmPayment
                     mCheckNumber = "API"
                 Case Enums.PaymentTypes.Cash
                     mCheckNumber = "Cash"
-                Case Enums.PaymentTypes.CashierCheck
+                Case Enums.PaymentTypes.CashiersCheck
                     mCheckNumber = "Cashier Check"
                 Case Enums.PaymentTypes.MiscCharge
                     mCheckNumber = ""
@@ -718,7 +718,7 @@ Public Class frmPayment
                         CheckNumSTR = strCheckNumber.ToString
                     End If
                     Me.mCheckNumber = CheckNumSTR
-                Case Enums.PaymentTypes.Wire
+                Case Enums.PaymentTypes.WireTransfer
                     Me.mCheckNumber = "Wire Transfer"
                 Case Enums.PaymentTypes.Other
                     'Do nothing

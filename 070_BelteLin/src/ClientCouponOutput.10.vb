@@ -61,7 +61,7 @@ Partial Public Class ClientCouponOutput
                             Dim accnt As String = sNull(cbr("AccountNumber"))
                             Dim accntnumm As String = GetAccountNumber(cbRec.ClientID, CBool(bNull(cbr("RemoveTAcctExtension"))), accnt, cbRec.TAcctID)
                             Dim tAccountNumber As String = ""
-                            If CInt(iNull(cbr("LockboxType"))) = Common_Objects.Enums.LockboxConsolidationTypes.LockboxSelectedAccountBAM080081 Then
+                            If CInt(iNull(cbr("LockboxType"))) = 4 Then
                                 tAccountNumber = SharedObjects.Functions.PadValueLeft(cbRec.BACSuffixNumber, 4) & accnt & GetTAcctNumber(cbRec.TAcctID, True)
                             Else
                                 tAccountNumber = accntnumm

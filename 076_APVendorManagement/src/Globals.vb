@@ -13,7 +13,7 @@ Module Globals
     Private WithEvents mDT As CaliberData.Data = Nothing
     Public fMain As frmDXMain = Nothing
 
-    Public DivisionNodeBackColor As Color = Drawing.Color.Green
+    Public DivisionNodeBackColor As Color = Color.Green
 
     Public Property DT() As CaliberData.Data
         Get

@@ -1,4 +1,3 @@
-Imports APClasses.Functions
 Imports AlmeVo
 Imports CommonClasses
 Imports CommonObjects

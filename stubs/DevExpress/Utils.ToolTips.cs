@@ -14,6 +14,7 @@ namespace DevExpress.Utils
         public DXMouseEventArgs(MouseButtons buttons, int clicks, int x, int y, int delta) : base(buttons, clicks, x, y, delta) { }
         public bool Handled { get; set; }
         public static DXMouseEventArgs GetMouseArgs(EventArgs e) => e as DXMouseEventArgs ?? (e is MouseEventArgs m ? new DXMouseEventArgs(m.Button, m.Clicks, m.X, m.Y, m.Delta) : new DXMouseEventArgs(MouseButtons.None, 0, 0, 0, 0));
+        public static DXMouseEventArgs GetMouseArgs(Control control, EventArgs e) => GetMouseArgs(e);
     }
 
     public enum ToolTipType { Default = 0, Standard, SuperTip, Flyout }

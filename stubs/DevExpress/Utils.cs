@@ -11,6 +11,8 @@ namespace DevExpress.Utils
 {
     /// <summary>When a grid cell's editor opens: on mouse down, mouse up, a click ...</summary>
     public enum EditorShowMode { Default = 0, MouseDown, MouseUp, Click, MouseDownFocused }
+    /// <summary>The URI of one of the suite's named images (such as "Show"), set on a bar item's ImageUri.</summary>
+    public class DxImageUri : DevExpress.XtraBars.ImageUri { public DxImageUri(string uri) : base(uri) { } }
     public enum DefaultBoolean { True = 0, False = 1, Default = 2 }
     public enum HorzAlignment { Default = 0, Near = 1, Center = 2, Far = 3 }
     public enum VertAlignment { Default = 0, Top = 1, Center = 2, Bottom = 3 }

@@ -93,6 +93,8 @@ namespace DevExpress.XtraBars
             Items = new BarManagerItems(this);
         }
         public BarManager(IContainer container) : this() { container?.Add(this); }
+        /// <summary>Closes the popup menus of this manager that are open.</summary>
+        public void CloseMenus() { foreach (var m in PopupMenu.Shown.Where(m => m.Manager == this).ToList()) m.HidePopup(); }
         public BarDockControls DockControls { get; } = new BarDockControls();
         public Bars Bars { get; }
         public BarManagerItems Items { get; }
@@ -314,6 +316,8 @@ namespace DevExpress.XtraBars
 
     public class ImageUri
     {
+        public ImageUri() { }
+        public ImageUri(string uri) { Uri = uri ?? ""; }
         public string Uri { get; set; } = "";
         /// <summary>A Designer may set the URI as plain text.</summary>
         public static implicit operator ImageUri(string uri) => new ImageUri { Uri = uri ?? "" };
@@ -343,7 +347,7 @@ namespace DevExpress.XtraBars
         public object Tag { get; set; }
         public BarItemImageOptions ImageOptions { get; }
         public BarItemAppearances ItemAppearance { get; } = new BarItemAppearances();
-        public ImageUri ImageUri { get; } = new ImageUri();
+        public ImageUri ImageUri { get; set; } = new ImageUri();
         public BarItemLinkAlignment Alignment { get; set; }
         public BarItemPaintStyle PaintStyle { get; set; }
         public DevExpress.XtraEditors.Controls.BorderStyles Border { get; set; }
@@ -482,6 +486,7 @@ namespace DevExpress.XtraBars
         public BarEditItem() { }
         public BarEditItem(BarManager manager, RepositoryItem edit) { Edit = edit; manager?.Items.Add(this); }
         public RepositoryItem Edit { get; set; }
+        public DevExpress.Utils.EditorShowMode EditorShowMode { get; set; }
         public int EditWidth { get => editWidth; set { editWidth = value; foreach (var l in Links) if (l.ToolItem is ToolStripControlHost h) h.Width = value; } }
         /// <summary>The editor's size in the bar: its width is EditWidth.</summary>
         public Size Size { get => new Size(EditWidth, editHeight); set { editHeight = value.Height; EditWidth = value.Width; } }
@@ -580,8 +585,13 @@ namespace DevExpress.XtraBars
                 menu.Items.Add(mi);
             }
             menu.Closed += (s, e) => CloseUp?.Invoke(this, EventArgs.Empty);
+            openMenu = menu; Shown.Add(this);
+            menu.Closed += (s, e) => { Shown.Remove(this); if (openMenu == menu) openMenu = null; };
             menu.Show(screenPoint);
         }
-        public void HidePopup() { }
+        ContextMenuStrip openMenu;
+        /// <summary>The popup menus open now (BarManager.CloseMenus closes its own).</summary>
+        internal static readonly List<PopupMenu> Shown = new List<PopupMenu>();
+        public void HidePopup() { openMenu?.Close(); }
     }
 }

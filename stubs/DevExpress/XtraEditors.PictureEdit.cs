@@ -21,6 +21,10 @@ namespace DevExpress.XtraEditors.Repository
         public PictureSizeMode SizeMode { get => sizeMode; set { sizeMode = value; OnPropertiesChanged(); } }
         public CameraMenuItemVisibility ShowCameraMenuItem { get; set; }
         public bool ShowMenu { get; set; } = true;
+        public float ZoomAccelerationFactor { get; set; } = 1f;
+        ContextMenuStrip contextMenu;
+        /// <summary>The menu a right-click on the picture opens.</summary>
+        public ContextMenuStrip ContextMenuStrip { get => contextMenu; set { contextMenu = value; if (OwnerEdit != null) OwnerEdit.ContextMenuStrip = value; } }
         public override BaseEdit CreateEditor() { var e = new PictureEdit(); e.Properties.Assign(this); return e; }
         public override void Assign(RepositoryItem item)
         {

@@ -645,6 +645,7 @@ namespace DevExpress.XtraEditors
         public AppearanceObject AppearancePressed { get; } = new AppearanceObject();
         public bool AllowHtmlString { get; set; }
         public bool LineVisible { get; set; }
+        public IStyleController StyleController { get; set; }
         public LookAndFeel.UserLookAndFeel LookAndFeel { get; } = new LookAndFeel.UserLookAndFeel(null);
         public LabelAutoSizeMode AutoSizeMode
         {

@@ -34,13 +34,20 @@ namespace DevExpress.XtraTreeList
         public bool ReadOnly { get; set; }
         public bool AllowExpandOnDblClick { get; set; } = true;
         public bool KeepSelectedOnClick { get; set; } = true;
+        public bool AllowIndeterminateCheckState { get; set; }
+        public bool AllowBoundCheckBoxesInVirtualMode { get; set; }
     }
     public class TreeListOptionsSelection
     {
         public bool MultiSelect { get; set; }
         public bool EnableAppearanceFocusedCell { get; set; } = true;
         public bool SelectNodesOnRightClick { get; set; }
+        public bool EnableAppearanceFocusedRow { get; set; } = true;
     }
+    public enum ShowFilterPanelMode { Default, ShowAlways, Never }
+    public enum DefaultNodeCheckBoxStyle { Default, Check, Radio }
+    public enum LineStyle { None, Percent50, Dark, Light, Solid, Wide, Large }
+    public enum TreeListState { Regular, Editing, ColumnDragging, ColumnSizing, NodeDragging, Design }
     public enum DrawFocusRectStyle { None = 0, CellFocus, RowFocus, RowFullFocus }
     public class TreeListOptionsView
     {
@@ -51,6 +58,12 @@ namespace DevExpress.XtraTreeList
         public bool ShowCheckBoxes { get; set; }
         public bool ShowRoot { get; set; } = true;
         public bool EnableAppearanceOddRow { get; set; }
+        public ShowFilterPanelMode ShowFilterPanelMode { get; set; }
+        public DefaultNodeCheckBoxStyle CheckBoxStyle { get; set; }
+        internal TreeList Owner;
+        bool showButtons = true;
+        /// <summary>The expand/collapse buttons beside nodes that have children.</summary>
+        public bool ShowButtons { get => showButtons; set { showButtons = value; if (Owner != null) Owner.View.ShowPlusMinus = value; } }
         public DrawFocusRectStyle FocusRectStyle { get; set; }
     }
 
@@ -119,8 +132,28 @@ namespace DevExpress.XtraTreeList
         public Graphics Graphics { get; }
         public Rectangle Bounds { get; }
         public bool Handled { get; set; }
+        /// <summary>The check box's drawing state; Disabled draws it greyed.</summary>
+        public DevExpress.Utils.Drawing.ObjectInfoArgs ObjectArgs { get; } = new DevExpress.Utils.Drawing.ObjectInfoArgs();
     }
     public delegate void CustomDrawNodeCheckBoxEventHandler(object sender, CustomDrawNodeCheckBoxEventArgs e);
+
+    public enum NodeChangeTypeEnum { CheckedState }
+    /// <summary>Raised after a node changed (its check state, by the user or in code).</summary>
+    public class NodeChangedEventArgs : NodeEventArgs
+    {
+        public NodeChangedEventArgs(TreeListNode node, NodeChangeTypeEnum changeType) : base(node) { ChangeType = changeType; }
+        public NodeChangeTypeEnum ChangeType { get; }
+    }
+    public delegate void NodeChangedEventHandler(object sender, NodeChangedEventArgs e);
+
+    /// <summary>Raised before a node's cell is drawn; the handler may change the appearance it is drawn with.</summary>
+    public class GetCustomNodeCellStyleEventArgs : NodeEventArgs
+    {
+        public GetCustomNodeCellStyleEventArgs(TreeListNode node, Columns.TreeListColumn column, AppearanceObject appearance) : base(node) { Column = column; Appearance = appearance; }
+        public Columns.TreeListColumn Column { get; }
+        public AppearanceObject Appearance { get; }
+    }
+    public delegate void GetCustomNodeCellStyleEventHandler(object sender, GetCustomNodeCellStyleEventArgs e);
 
     /// <summary>The brushes the tree list paints with.</summary>
     public class TreeListResourceCache
@@ -177,6 +210,7 @@ namespace DevExpress.XtraTreeList
             Nodes = new TreeListNodes(this, null);
             Columns = new TreeListColumnCollection(this);
             Selection = new TreeListMultiSelection(this);
+            OptionsView.Owner = this;
             View.AfterSelect += (s, e) => { if (!syncing && e.Node?.Tag is TreeListNode n) { FocusedNode = n; if (!Selection.Contains(n)) { Selection.Clear(); Selection.Add(n); } } };
             View.BeforeExpand += (s, e) => { if (e.Node.Tag is TreeListNode n) { var a = new BeforeExpandEventArgs(n); BeforeExpand?.Invoke(this, a); e.Cancel = !a.CanExpand; } };
             View.AfterExpand += (s, e) => { if (e.Node.Tag is TreeListNode n) { n.expanded = true; AfterExpand?.Invoke(this, new NodeEventArgs(n)); } };
@@ -191,12 +225,24 @@ namespace DevExpress.XtraTreeList
             View.DrawNode += (s, e) =>
             {
                 e.DrawDefault = true;
+                if (nodeCellStyle != null && e.Node.Tag is TreeListNode cn)
+                {
+                    var app = new AppearanceObject { Font = e.Node.NodeFont ?? View.Font };
+                    nodeCellStyle(this, new GetCustomNodeCellStyleEventArgs(cn, Columns.Count > 0 ? Columns[0] : null, app));
+                    bool sel = (e.State & TreeNodeStates.Selected) != 0;
+                    using (var b = new SolidBrush(sel ? SystemColors.Highlight : app.BackColor.IsEmpty ? View.BackColor : app.BackColor)) e.Graphics.FillRectangle(b, e.Bounds);
+                    TextRenderer.DrawText(e.Graphics, e.Node.Text, app.Font, e.Bounds, sel ? SystemColors.HighlightText : app.ForeColor.IsEmpty ? View.ForeColor : app.ForeColor, TextFormatFlags.VerticalCenter | TextFormatFlags.Left);
+                    e.DrawDefault = false;
+                }
                 if (customDrawNodeCheckBox == null || !View.CheckBoxes || !(e.Node.Tag is TreeListNode n)) return;
                 var box = new Rectangle(e.Bounds.Left - 16, e.Bounds.Top, 16, e.Bounds.Height);
-                customDrawNodeCheckBox(this, new CustomDrawNodeCheckBoxEventArgs(n, e.Graphics, box));
+                var cb = new CustomDrawNodeCheckBoxEventArgs(n, e.Graphics, box);
+                customDrawNodeCheckBox(this, cb);
+                if (!cb.Handled && cb.ObjectArgs.State == DevExpress.Utils.Drawing.ObjectState.Disabled)
+                    CheckBoxRenderer.DrawCheckBox(e.Graphics, new Point(box.Left + 1, box.Top + (box.Height - 13) / 2), n.Checked ? System.Windows.Forms.VisualStyles.CheckBoxState.CheckedDisabled : System.Windows.Forms.VisualStyles.CheckBoxState.UncheckedDisabled);
             };
             View.AfterCollapse += (s, e) => { if (e.Node.Tag is TreeListNode n) { n.expanded = false; AfterCollapse?.Invoke(this, new NodeEventArgs(n)); } };
-            View.AfterCheck += (s, e) => { if (!syncing && e.Node.Tag is TreeListNode n) { n.check = e.Node.Checked; AfterCheckNode?.Invoke(this, new NodeEventArgs(n)); } };
+            View.AfterCheck += (s, e) => { if (!syncing && e.Node.Tag is TreeListNode n) { bool changed = n.check != e.Node.Checked; n.check = e.Node.Checked; AfterCheckNode?.Invoke(this, new NodeEventArgs(n)); if (changed) RaiseNodeChanged(n); } };
             View.NodeMouseClick += (s, e) => OnClick(new MouseEventArgs(e.Button, e.Clicks, e.X, e.Y, e.Delta));
             View.NodeMouseDoubleClick += (s, e) => OnDoubleClick(new MouseEventArgs(e.Button, e.Clicks, e.X, e.Y, e.Delta));
             View.MouseDown += (s, e) => OnMouseDown(e);
@@ -221,9 +267,18 @@ namespace DevExpress.XtraTreeList
         public event CustomDrawNodeCheckBoxEventHandler CustomDrawNodeCheckBox
         {
             add { customDrawNodeCheckBox += value; View.DrawMode = TreeViewDrawMode.OwnerDrawText; }
-            remove { customDrawNodeCheckBox -= value; if (customDrawNodeCheckBox == null) View.DrawMode = TreeViewDrawMode.Normal; }
+            remove { customDrawNodeCheckBox -= value; if (customDrawNodeCheckBox == null && nodeCellStyle == null) View.DrawMode = TreeViewDrawMode.Normal; }
         }
         CustomDrawNodeCheckBoxEventHandler customDrawNodeCheckBox;
+        /// <summary>While it has handlers the tree view draws its nodes' text itself, in the appearance the handlers give.</summary>
+        public event GetCustomNodeCellStyleEventHandler NodeCellStyle
+        {
+            add { nodeCellStyle += value; View.DrawMode = TreeViewDrawMode.OwnerDrawText; }
+            remove { nodeCellStyle -= value; if (customDrawNodeCheckBox == null && nodeCellStyle == null) View.DrawMode = TreeViewDrawMode.Normal; }
+        }
+        GetCustomNodeCellStyleEventHandler nodeCellStyle;
+        public event NodeChangedEventHandler NodeChanged;
+        internal void RaiseNodeChanged(TreeListNode n) => NodeChanged?.Invoke(this, new NodeChangedEventArgs(n, NodeChangeTypeEnum.CheckedState));
         public TreeListViewInfo ViewInfo => new TreeListViewInfo(this);
         public TreeListNodes Nodes { get; }
         public TreeListColumnCollection Columns { get; }
@@ -341,11 +396,39 @@ namespace DevExpress.XtraTreeList
         public void EndInit() { }
         public void RefreshDataSource() { }
         internal void SetChecks(bool show) => View.CheckBoxes = show;
+        /// <summary>Clears every node's check box.</summary>
+        public void UncheckAll() { foreach (TreeListNode n in GetNodeList()) n.Checked = false; }
+        /// <summary>The tree keeps no focused column apart from its first: nothing to clear.</summary>
+        public void ClearFocusedColumn() { }
+        /// <summary>The index, among the shown nodes, of the node at the top of the view.</summary>
+        public int TopVisibleNodeIndex
+        {
+            get { var shown = GetNodeList().Cast<TreeListNode>().Where(x => x.ViewNode != null && x.ViewNode.IsVisible || x.ViewNode == View.TopNode).ToList(); int i = shown.FindIndex(x => x.ViewNode == View.TopNode); return i < 0 ? 0 : i; }
+            set { var shown = GetNodeList().Cast<TreeListNode>().Where(x => x.ViewNode != null).ToList(); if (value >= 0 && value < shown.Count) View.TopNode = shown[value].ViewNode; }
+        }
+        /// <summary>The tree edits no cells in place, so it is always Regular.</summary>
+        public TreeListState State => TreeListState.Regular;
+        public LineStyle TreeLineStyle { get => View.ShowLines ? LineStyle.Percent50 : LineStyle.None; set => View.ShowLines = value != LineStyle.None; }
     }
 }
 
 namespace DevExpress.XtraTreeList.Columns
 {
+    /// <summary>Whether the column's cells may be edited; the tree edits no cells in place, so these are kept only.</summary>
+    public class TreeListOptionsColumn
+    {
+        public bool AllowEdit { get; set; } = true;
+        public bool ReadOnly { get; set; }
+        public bool ShowInCustomizationForm { get; set; } = true;
+        public bool AllowSize { get; set; } = true;
+        public bool AllowMove { get; set; } = true;
+        public bool AllowSort { get; set; } = true;
+        public bool AllowMoveToCustomizationForm { get; set; } = true;
+    }
+    public class TreeListOptionsColumnFilter
+    {
+        public bool AllowFilter { get; set; } = true;
+    }
     public class TreeListColumn
     {
         string caption = "";
@@ -361,6 +444,8 @@ namespace DevExpress.XtraTreeList.Columns
         public object Tag { get; set; }
         public FormatInfo Format { get; } = new FormatInfo();
         public DevExpress.XtraGrid.ColumnSortMode SortMode { get; set; }
+        public TreeListOptionsColumn OptionsColumn { get; } = new TreeListOptionsColumn();
+        public TreeListOptionsColumnFilter OptionsFilter { get; } = new TreeListOptionsColumnFilter();
         /// <summary>The order the tree sorts its nodes in by this column (on EndSort).</summary>
         public SortOrder SortOrder { get; set; } = SortOrder.None;
     }
@@ -419,7 +504,7 @@ namespace DevExpress.XtraTreeList.Nodes
             get => expanded;
             set { expanded = value; if (ViewNode != null) { if (value) ViewNode.Expand(); else ViewNode.Collapse(); } }
         }
-        public bool Checked { get => check; set { check = value; if (ViewNode != null) ViewNode.Checked = value; } }
+        public bool Checked { get => check; set { bool changed = check != value; check = value; if (ViewNode != null) ViewNode.Checked = value; if (changed) TreeList?.RaiseNodeChanged(this); } }
         public CheckState CheckState { get => check ? CheckState.Checked : CheckState.Unchecked; set => Checked = value == CheckState.Checked; }
         public bool Selected
         {
