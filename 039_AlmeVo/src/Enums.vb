@@ -1509,6 +1509,10 @@ Public Class Enums
         [New] = 1
         Modified = 2
         Deleted = 3
+        ' Names the vendor control's pieces (076) use for the same states.
+        None = NoChange : Idle = NoChange : VIEW_STATE = NoChange : fsBrowse = NoChange : NotInEditMode = NoChange : Loaded = NoChange
+        Edit = Modified : Editing = Modified : Edited = Modified : InEditMode = Modified : Dirty = Modified : Updating = Modified
+        Creating = [New] : InAddMode = [New] : Delete = Deleted
     End Enum
 
     Public Enum Frequencies

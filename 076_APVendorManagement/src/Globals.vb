@@ -53,7 +53,7 @@ Module Globals
 
         a = New Alert
         a.AlertDate = CDate(Today)
-        a.AlertEventType = Enums.AlertEventTypes.GLEntriesPosted
+        a.AlertEventType = Enums.AlertEventTypes.GLEntryPosted
         a.AlertParameters.Add(New AlertExecuteParameter("AccountID", AccountID))
         a.Amount = Amount
 
@@ -64,4 +64,10 @@ Module Globals
     Public gUserSettingsPath As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Caliber\"
     Public gCaliberExpress As Boolean = False
     Public wt As New Wait
+
+    Public ReadOnly Property gBrandName As String
+        Get
+            Return AlmeVo.Globals.gBrandName
+        End Get
+    End Property
 End Module

@@ -103,7 +103,7 @@ Public Class frm1099Info
                 Dim bAdd As Boolean = True
                 ' Corporate-accounting clients are left out unless the management company allows
                 ' corporate accounting.
-                If iNull(iNull(dRow("MainModule"), 0, True), 0, True) = Enums.CaliberMainModules.cmSIN_Corp AndAlso Not gMgmtCoAllowCorporateAccounting Then
+                If iNull(iNull(dRow("MainModule"), 0, True), 0, True) = Enums.CaliberMainModules.CorporateAcct AndAlso Not gMgmtCoAllowCorporateAccounting Then
                     bAdd = False
                 End If
                 If bAdd Then
@@ -130,7 +130,7 @@ Public Class frm1099Info
     End Sub
 
     Private Sub frm1099Info_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
-        Functions.PaintGradient(ClientRectangle, e)
+        ThemeTools.Functions.PaintGradient(ClientRectangle, e)
     End Sub
 
 End Class

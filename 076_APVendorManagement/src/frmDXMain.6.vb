@@ -211,7 +211,7 @@ Partial Public Class frmDXMain
 				Dim reVendList As New Reports.VendorListReport(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, SharedObjects.Globals.gUsr), aPage)
 				reVendList.RunReport(sReportName)
 
-				Functions.ShowReportViewer(reVendList, False)
+				ReportGenUtility.Functions.ShowReportViewer(reVendList, False)
 			End If
 
 		Catch ex As Exception

@@ -162,7 +162,7 @@ Partial Public Class frmSelectInvoicesOptions
                 Dim bIncludeClient As Boolean = True
                 ' Corporate accounting clients are left out unless the management company allows
                 ' corporate accounting.
-                If xNullFunctions.iNull(c.MainModule, 0, True) = Enums.CaliberMainModules.CorporateAccounting AndAlso Not Common_Objects.Globals.gMgmtCoAllowCorporateAccounting Then
+                If xNullFunctions.iNull(c.MainModule, 0, True) = Enums.CaliberMainModules.CorporateAcct AndAlso Not Common_Objects.Globals.gMgmtCoAllowCorporateAccounting Then
                     bIncludeClient = False
                 End If
                 If bIncludeClient Then

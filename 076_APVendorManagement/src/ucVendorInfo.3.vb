@@ -47,7 +47,7 @@ Partial Public Class ucVendorInfo
 
 #Region "Variables"
 
-    Private State As AlmeVo.Enums.FormStates = Enums.FormStates.VIEW_STATE
+    Friend State As AlmeVo.Enums.FormStates = Enums.FormStates.VIEW_STATE
     Private bIsLoading As Boolean = True
     Private bNeedsReload As Boolean = False
     Private bShowGroups As Boolean = False
@@ -234,7 +234,7 @@ Partial Public Class ucVendorInfo
                 If bPreventInfoUpdate And (gUsr.AllowedRoleProperties.Contains("Administrator") Or gUsr.AllowedRoleProperties.Contains("Accounting Administrator")) Then
                     Dim SettingValue = ""
                     If DT.GetSettingValue("AllowVendorSave", SettingValue, errMsg) Then
-                        If xNullFunctions.bNull(Functions.DECRYPT64(SettingValue), 0, True) = True Then
+                        If xNullFunctions.bNull(SharedObjects.Functions.DECRYPT64(SettingValue), 0, True) = True Then
                             bPreventInfoUpdate = False 'Override is active - so unset this variable
                         End If
                     End If

@@ -206,11 +206,11 @@ Partial Public Class ucVendorInfo
         ' set.
         If c.IsTrainingClient Then
             LoadNode = True
-        ElseIf c.IsActive And c.MainModule = AlmeVo.Enums.CaliberMainModules.Caliber Then
+        ElseIf c.IsActive And c.MainModule = AlmeVo.Enums.CaliberMainModules.HOA Then
             LoadNode = True
-        ElseIf c.IsActive And c.MainModule = AlmeVo.Enums.CaliberMainModules.PropertyAccounting Then
+        ElseIf c.IsActive And c.MainModule = AlmeVo.Enums.CaliberMainModules.Rental Then
             LoadNode = True
-        ElseIf c.IsActive And c.MainModule = AlmeVo.Enums.CaliberMainModules.Management And Common_Objects.Globals.gMgmtCoAllowCorpAccounting Then
+        ElseIf c.IsActive And c.MainModule = AlmeVo.Enums.CaliberMainModules.CorporateAcct And Common_Objects.Globals.gMgmtCoAllowCorpAccounting Then
             LoadNode = True
         End If
 

@@ -123,9 +123,11 @@ namespace Microsoft.Office.Interop.Excel
         public PageSetup PageSetup { get; } = new PageSetup();
 
         /// <summary>The block of cells from Cell1 to Cell2 (two cells of this sheet); its formatting goes to each of them.</summary>
-        public Range Range(object Cell1, object Cell2)
+        public Range Range(object Cell1, object Cell2 = null)
         {
-            Range a = (Range)Cell1, b = (Range)Cell2;
+            // An address such as "A1:D1" names both corner cells.
+            if (Cell1 is string addr) { var ends = addr.Split(':'); Cell1 = At(ends[0]); if (Cell2 == null && ends.Length > 1) Cell2 = At(ends[1]); }
+            Range a = (Range)Cell1, b = (Range)(Cell2 ?? Cell1);
             var block = new Range();
             for (int r = Math.Min(a.Row, b.Row); r <= Math.Max(a.Row, b.Row); r++)
                 for (int c = Math.Min(a.Column, b.Column); c <= Math.Max(a.Column, b.Column); c++)
@@ -139,10 +141,20 @@ namespace Microsoft.Office.Interop.Excel
         /// <summary>The one-based column, for its width and alignment.</summary>
         public Range Columns(object ColumnIndex)
         {
-            int c = Convert.ToInt32(ColumnIndex);
+            // A letter address ("A:D") gives its first column.
+            int c = ColumnIndex is string letters ? ColumnNumber(letters.Split(':')[0]) : Convert.ToInt32(ColumnIndex);
             if (!columns.TryGetValue(c, out var col)) columns[c] = col = new Range();
             return col;
         }
+
+        static int ColumnNumber(string letters)
+        {
+            int c = 0;
+            foreach (char ch in letters.ToUpperInvariant()) if (char.IsLetter(ch)) c = c * 26 + (ch - 'A' + 1);
+            return c;
+        }
+
+        Range At(string a1) => Cells(int.Parse(new string(a1.Where(char.IsDigit).ToArray())), ColumnNumber(a1));
 
         internal void WriteXml(System.Text.StringBuilder sb)
         {

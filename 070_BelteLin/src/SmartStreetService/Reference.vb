@@ -60,5 +60,20 @@ Namespace com.mysmartstreet.www
             fileExtension = CType(results(3), String)
             Return CType(results(0), String)
         End Function
+
+        ''' <summary>
+        ''' Fetches the images of the check with the service's transaction id. Returns the service's
+        ''' message ("Success" when found); the front and back images come back in the ByRef arguments.
+        ''' </summary>
+        <SoapDocumentMethod("http://www.mysmartstreet.com/GetCheckImageData", RequestNamespace:="http://www.mysmartstreet.com/", ResponseNamespace:="http://www.mysmartstreet.com/",
+            Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Wrapped)>
+        Public Function GetCheckImageData(ByVal userName As String, ByVal password As String, ByVal transactionID As String,
+                                          <System.Xml.Serialization.XmlElement(DataType:="base64Binary")> ByRef frontImage() As Byte,
+                                          <System.Xml.Serialization.XmlElement(DataType:="base64Binary")> ByRef backImage() As Byte) As String
+            Dim results() As Object = Invoke("GetCheckImageData", New Object() {userName, password, transactionID, frontImage, backImage})
+            frontImage = CType(results(1), Byte())
+            backImage = CType(results(2), Byte())
+            Return CType(results(0), String)
+        End Function
     End Class
 End Namespace
