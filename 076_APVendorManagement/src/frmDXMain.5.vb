@@ -452,11 +452,11 @@ Partial Public Class frmDXMain
             LoadVendorList(Nothing)
             Dim node As TreeListNode = Nothing
             ' With a flat List(Of Vendor) data source the node is found by name. When grouped, the
-            ' group node whose VendorNode holds this vendor is found and its first child is taken.
+            ' group node holding this vendor is found and its first child is taken.
             If TypeOf Me.tvMain.DataSource Is List(Of Vendor) Then
                 node = Me.tvMain.FindNodeByFieldValue("CompanyName", v.ToString)
             Else
-                node = Me.tvMain.Nodes.FirstOrDefault(Function(x) CType(x.Tag, VendorNode).vendor Is v).FirstNode
+                node = Me.tvMain.Nodes.FirstOrDefault(Function(x) x.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode).Any(Function(c) c.Tag Is v)).FirstNode
             End If
             If Not node Is Nothing Then
                 Me.tvMain.FocusedNode = node

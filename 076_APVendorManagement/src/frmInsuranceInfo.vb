@@ -73,7 +73,7 @@ Public Class frmInsuranceInfo
 
                 ' A date at or before dNull means no date. The picker shows today but stays
                 ' unchecked, and saving while unchecked writes dNull back.
-                If .BeginDate <= xNullFunctions.dNull Then
+                If .BeginDate <= xNullFunctions.dNull(Nothing) Then
                     dpBegin.Value = Today
                     dpBegin.Checked = False
                 Else
@@ -81,7 +81,7 @@ Public Class frmInsuranceInfo
                     dpBegin.Checked = True
                 End If
 
-                If .ExpirationDate <= xNullFunctions.dNull Then
+                If .ExpirationDate <= xNullFunctions.dNull(Nothing) Then
                     dpExpire.Value = Today
                     dpExpire.Checked = False
                 Else
@@ -208,7 +208,7 @@ Public Class frmInsuranceInfo
             If dpBegin.Checked Then
                 .BeginDate = dpBegin.Value
             Else
-                .BeginDate = dNull()
+                .BeginDate = dNull(Nothing)
             End If
 
             If dpExpire.Checked Then
@@ -217,7 +217,7 @@ Public Class frmInsuranceInfo
                 ' that whole day counts as covered.
                 .ExpirationDate = dpExpire.Value.ToShortDateString & " 11:59:59 PM"
             Else
-                .ExpirationDate = dNull()
+                .ExpirationDate = dNull(Nothing)
             End If
 
             .Notes = txtNotes.Text

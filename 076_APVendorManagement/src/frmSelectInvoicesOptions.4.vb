@@ -485,7 +485,7 @@ Partial Public Class frmSelectInvoicesOptions
         sBuilder.Append(vbCrLf)
         sBuilder.Append("</body></html>")
 
-        ShowReportViewer(sBuilder.ToString, ReportTypes.InvoiceReport, HTMLTitle)
+        ShowReportViewer(sBuilder.ToString, ReportTypes.InvoiceLog, HTMLTitle)
     End Sub
 
 End Class

@@ -151,7 +151,7 @@ Partial Public Class frmSelectInvoicesOptions
 
         ' Returns an empty string when the table is missing or empty, or when line items are not
         ' requested.
-        If dt IsNot Nothing AndAlso Me.rShowLineItemsAndTotals.Checked AndAlso dt.Rows.Count > 0 Then
+        If dt IsNot Nothing AndAlso Me.chkShowDetail.Checked AndAlso dt.Rows.Count > 0 Then
 
             ' New row
             sb.Append("<tr><td colspan=""" & VisibleColumns.ToString & """><table class=""bodyStyle_detail"" cellspacing=""0"" cellpadding=""0"" border=""0""><tr>")

@@ -81,7 +81,7 @@ Public Class frmVendorNotes
     Public Sub LoadForm(Optional docID As Integer = 0)
         If curNote Is Nothing Then
             curNote = New VendorNote(New ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr))
-            curNote.Type = NoteTypes.Employee
+            curNote.Type = NoteTypes.Vendor
             Me.dpDate.Value = Now()
             Me.dpTime.Value = Now()
             Me.cboCategories.SelectedIndex = -1

@@ -223,7 +223,7 @@ Partial Public Class ucVendorInfo
                         Dim integrationPartner = CommonFunctions.GetBankIntegrationPartner(acct.Bank.BankID)
                         Dim transactionId As String = inv.VoidGLTransactionID
                         Dim customerName = CommonFunctions.GetClientNameFromClientID(acct.ClientID, DT)
-                        Dim mgmtCo As Caliber.Base.Models.MgmtCoSetting = CommonFunctions.GetMgmtCoSetting(DT)
+                        Dim mgmtCo As Telmevia.Base.Models.MgmtCoSetting = CommonFunctions.GetMgmtCoSetting(DT)
 
 
                         ' For partner 13 the void transaction ID is replaced with the one returned
@@ -514,13 +514,13 @@ Partial Public Class ucVendorInfo
                 ' The grid row handle is used as the index into MailingMatrices, so the grid rows
                 ' must stay in the same order as that collection.
                 Dim item As CommonClasses.MailingMatrixSetting = CType(curVendor.MailingMatrices(e.RowHandle), CommonClasses.MailingMatrixSetting)
-                item.State = Enums.ObjectStates.Updating
+                item.State = Enums.ObjectStates.Modified
                 If e.Column.FieldName = "Mail" Then
                     item.Mail = CType(e.Value, Boolean)
                 ElseIf e.Column.FieldName = "Email" Then
                     item.Email = CType(e.Value, Boolean)
                 End If
-                item.UserType = CommonClasses.MailingMatrixItem.UserTypes.User
+                item.UserType = CommonClasses.MailingMatrixItem.UserTypes.Vendor
                 item.RefID = curVendor.VendorID
 
                 ' Only a form in the None state moves to Updating. Any other state, such as a new

@@ -263,11 +263,11 @@ Partial Public Class ucVendorInfo
 			Dim newState As VendorAssignment.AssignStates
 			If nd Is Nothing = False Then
 				' Tree state maps to assignment state: Unchecked to Unassigned, Checked to
-				' Assigned, Indeterminate to Excluded.
+				' Assigned, Indeterminate to DoNotAssign.
 				Select Case nd.CheckState
 					Case CheckState.Unchecked : newState = VendorAssignment.AssignStates.Unassigned
 					Case CheckState.Checked : newState = VendorAssignment.AssignStates.Assigned
-					Case CheckState.Indeterminate : newState = VendorAssignment.AssignStates.Excluded
+					Case CheckState.Indeterminate : newState = VendorAssignment.AssignStates.DoNotAssign
 				End Select
 
 				''BY THIS POINT WE HAVE THE NODE TYPE AND ID - EITHER GROUP, CLIENT, OR PROJECT LEVEL AND ID
@@ -315,10 +315,10 @@ Partial Public Class ucVendorInfo
 				''SO - THEN WE NEED THE ID OF THE DIVISION ITSELF
 				nID = CType(n.Tag, Common_Objects.Division).DivisionID
 			ElseIf TypeOf n.Tag Is Common_Objects.Client Then
-				nType = Enums.ObjectTypes.ClientName
+				nType = Enums.ObjectTypes.Client
 				nID = CType(n.Tag, Common_Objects.Client).ClientID
 			ElseIf TypeOf n.Tag Is Common_Objects.Group Then
-				nType = Enums.ObjectTypes.GroupName
+				nType = Enums.ObjectTypes.Group
 				nID = CType(n.Tag, Common_Objects.Group).ID
 			End If
 		End Sub
@@ -428,25 +428,25 @@ Partial Public Class ucVendorInfo
 			If TypeOf n.Tag Is Common_Objects.DataItemObject Then
 				nt = CType(n.Tag, Common_Objects.DataItemObject).DataItemType
 				Select Case nt
-					Case Common_Objects.DataItemObject.DataItemTypes.DivisionName
+					Case Common_Objects.DataItemObject.DataItemTypes.Division
 						id = xNullFunctions.iNull(CType(n.Tag, Common_Objects.DataItemObject).MyDataRow("DivisionID"))
-					Case Common_Objects.DataItemObject.DataItemTypes.ClientName
+					Case Common_Objects.DataItemObject.DataItemTypes.Client
 						id = xNullFunctions.iNull(CType(n.Tag, Common_Objects.DataItemObject).MyDataRow("CustomerID"))
-					Case Common_Objects.DataItemObject.DataItemTypes.GroupName
+					Case Common_Objects.DataItemObject.DataItemTypes.Group
 						id = xNullFunctions.iNull(CType(n.Tag, Common_Objects.DataItemObject).MyDataRow("GroupID"))
 				End Select
 			ElseIf TypeOf n.Tag Is Common_Objects.Division Then
-				nt = Common_Objects.DataItemObject.DataItemTypes.DivisionName
+				nt = Common_Objects.DataItemObject.DataItemTypes.Division
 				id = CType(n.Tag, Common_Objects.Division).DivisionID
 			ElseIf TypeOf n.Tag Is Common_Objects.Client Then
-				nt = Common_Objects.DataItemObject.DataItemTypes.ClientName
+				nt = Common_Objects.DataItemObject.DataItemTypes.Client
 				id = CType(n.Tag, Common_Objects.Client).ClientID
 			ElseIf TypeOf n.Tag Is Common_Objects.Group Then
-				nt = Common_Objects.DataItemObject.DataItemTypes.GroupName
+				nt = Common_Objects.DataItemObject.DataItemTypes.Group
 				id = CType(n.Tag, Common_Objects.Group).ID
 			Else
 				''default
-				nt = Common_Objects.DataItemObject.DataItemTypes.GroupName
+				nt = Common_Objects.DataItemObject.DataItemTypes.Group
 				id = 0
 			End If
 		End Sub

@@ -359,7 +359,7 @@ Partial Public Class ucVendorInfo
                     ' Cleared first, then the Tag of each checked item is added. Because the Tags
                     ' are summed, each must be a distinct flag for the total to equal their
                     ' combination.
-                    .PaymentTypesAccepted = Enums.PaymentTypes.None
+                    .PaymentTypesAccepted = 0
                     ' The exemption is stored only while insurance tracking is on.
                     .InsuranceExempt = tsbInsuranceExempt.EditValue And bTrackInsurance
                     .ACHAccountNumber = txtACHAccountingNumber.Text.Trim

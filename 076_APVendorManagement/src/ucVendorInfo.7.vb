@@ -147,7 +147,7 @@ Partial Public Class ucVendorInfo
         If MsgBox("Are you sure you want to delete this vendor activity type?", CType(MsgBoxStyle.YesNo, MsgBoxStyle) Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2, "Confirm Delete") = CType(MsgBoxResult.Yes, MsgBoxResult) Then
             ' Arguments are the object type, the activity type id and the current user's
             ' RefID.
-            sSQL = "EXEC DeleteObject " & Common_Objects.DataItemObject.DataItemTypes.VendorActivityType & ", " & iNull(iNull(CType(clstActivityTypes.SelectedItem, ListItem).Value, 1), 1) & ", " & iNull(gUsr.RefID, 1)
+            sSQL = "EXEC DeleteObject " & AlmeVo.Enums.ObjectTypes.VendorActivityType & ", " & iNull(iNull(CType(clstActivityTypes.SelectedItem, ListItem).Value, 1), 1) & ", " & iNull(gUsr.RefID, 1)
             DT.ExecuteSQL(sSQL, errMessage, Nothing)
             clstActivityTypes.Items.Remove(clstActivityTypes.SelectedItem)
         End If

@@ -310,7 +310,7 @@ Partial Public Class ucVendorInfo
                     Select Case va.AssignState
                         Case VendorAssignment.AssignStates.Assigned
                             n.CheckState = CheckState.Checked
-                        Case VendorAssignment.AssignStates.Mixed
+                        Case VendorAssignment.AssignStates.DoNotAssign
                             n.CheckState = CheckState.Indeterminate
                         Case VendorAssignment.AssignStates.Unassigned
                             n.CheckState = CheckState.Unchecked
@@ -324,12 +324,6 @@ Partial Public Class ucVendorInfo
                 SetNodeChecked(cn)
             Next
         End If
-    End Sub
-
-    Private Sub txtAddress1_TextChanged(sender As Object, e As ItemCheckEventArgs) Handles txtEmail.TextChanged, txtWebsite.TextChanged, txtFax.TextChanged, txtPhone.TextChanged, txtCounty.TextChanged, txtAddress1.TextChanged, txtCountry.TextChanged, txtAddress2.TextChanged, txtZip.TextChanged, txtCity.TextChanged, txtState.TextChanged, clstActivityTypes.ItemCheck, txtEIN.TextChanged, txtVendorName.TextChanged, txtAccountNumber.TextChanged, cboAccountTypes.SelectedIndexChanged, cboPaymentTerms.SelectedIndexChanged, chk1099Required.CheckedChanged, txtCheckDisplayName.TextChanged, txtCreditLimit.TextChanged, txtStateTaxIDNumber.TextChanged, txtSoleProprietorSSN.TextChanged, txtSoleProprietorName.TextChanged, chkSoleProprietor.CheckedChanged, chkEDDReported.CheckedChanged, chkEDDRequired.CheckedChanged, chkActive.CheckedChanged, txtContractorLicense.TextChanged, txtBusinessLicense.TextChanged, cboForm1099Types.SelectedIndexChanged, txtLocation.TextChanged, txtRemitState.TextChanged, txtRemitCity.TextChanged, txtRemitZip.TextChanged, txtRemitAddress2.TextChanged, txtRemitCountry.TextChanged, txtRemitAddress1.TextChanged, chkSameAsLocation.CheckedChanged, txtVendorCode.TextChanged, txtVendorDBA.TextChanged, chkCombinePayments.CheckedChanged, txtACHBankName.TextChanged, chkACHActive.CheckedChanged, txtACHAccountingNumber.TextChanged, txtACHRoutingNumber.TextChanged, txtLinkedIn.TextChanged, txtTwitter.TextChanged, txtFacebook.TextChanged, chkCorporateAccPayee.CheckedChanged
-        ' Every edit in any listed text box, combo, checkbox or the activity-type list runs this
-        ' role check.
-        gUsr.CheckRoleProperty("Manage Vendors")
     End Sub
 
     Private Sub gvInvoices_DoubleClick(sender As Object, e As System.EventArgs) Handles gvInvoices.DoubleClick

@@ -429,7 +429,7 @@ Partial Public Class ucVendorInfo
     End Sub
 
     ''' <summary>
-    ''' Adding, deleting and editing a document each leave a different state (Edit, Delete, Edited)
+    ''' Adding and editing a document leave the form Modified (Edit, Edited), deleting one Deleted,
     ''' while all enable Save.
     ''' </summary>
     Private Sub uDocs_DocumentAdded(ByRef doc As Document) Handles uDocs.DocumentAdded

@@ -91,7 +91,7 @@ Public Class ucVendorNotes
 
             vNote.Type = AlmeVo.Enums.NoteTypes.Vendor
             vNote.RefID = mVendorID
-            vNote.RefType = AlmeVo.Enums.ObjectTypes.VendorCompany
+            vNote.RefType = AlmeVo.Enums.ObjectTypes.Vendor
             ' The grid is not told when the List changes, so it must be refreshed before the host
             ' is notified.
             gvNotes.RefreshData()

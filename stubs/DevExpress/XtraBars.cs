@@ -242,7 +242,7 @@ namespace DevExpress.XtraBars
         public LinkPersistInfo(BarItem item) { Item = item; }
         public LinkPersistInfo(BarItem item, bool beginGroup) { Item = item; BeginGroup = beginGroup; }
         /// <summary>The designer's full form: the link's own caption and width are taken only where userDefine names them.</summary>
-        public LinkPersistInfo(BarLinkUserDefines userDefine, BarItem item, string caption, bool beginGroup, bool visible, bool mostRecentlyUsed, int width, System.Drawing.Image glyph, BarItemPaintStyle paintStyle, string keyTip, string dropDownKeyTip)
+        public LinkPersistInfo(BarLinkUserDefines userDefine, BarItem item, string caption, bool beginGroup, bool visible, bool mostRecentlyUsed, int width, System.Drawing.Image glyph = null, BarItemPaintStyle paintStyle = default(BarItemPaintStyle), string keyTip = "", string dropDownKeyTip = "")
         {
             Item = item; BeginGroup = beginGroup; UserDefine = userDefine; Visible = visible;
             if ((userDefine & BarLinkUserDefines.Caption) != 0 && item != null) item.Caption = caption;

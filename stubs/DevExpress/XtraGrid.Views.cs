@@ -711,6 +711,20 @@ namespace DevExpress.XtraGrid.Views.Base
         internal ViewFilter(ColumnView view) { this.view = view; }
         public string NonColumnFilter { get => view.ActiveFilterString; set => view.ActiveFilterString = value; }
         public void Clear() => view.ActiveFilterString = "";
+        /// <summary>Adds a column's condition; it joins the conditions already set with AND.</summary>
+        public void Add(ViewColumnFilterInfo filter)
+        {
+            var cond = "(" + filter.Filter.FilterString + ")";
+            view.ActiveFilterString = string.IsNullOrEmpty(view.ActiveFilterString) ? cond : view.ActiveFilterString + " AND " + cond;
+        }
+    }
+
+    /// <summary>A column's filter condition, as given to ViewFilter.Add.</summary>
+    public class ViewColumnFilterInfo
+    {
+        public ViewColumnFilterInfo(XtraGrid.Columns.GridColumn column, XtraGrid.Columns.ColumnFilterInfo filter) { Column = column; Filter = filter; }
+        public XtraGrid.Columns.GridColumn Column { get; }
+        public XtraGrid.Columns.ColumnFilterInfo Filter { get; }
     }
 
     public class ColumnViewOptionsBehavior

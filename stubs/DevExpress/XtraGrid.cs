@@ -179,6 +179,14 @@ namespace DevExpress.XtraGrid.Columns
     }
 
     /// <summary>A column of a grid view bound to a field of the data source.</summary>
+    /// <summary>A filter condition (criteria text) and the text shown for it.</summary>
+    public class ColumnFilterInfo
+    {
+        public ColumnFilterInfo(string filterString, string displayText) { FilterString = filterString ?? ""; DisplayText = displayText ?? ""; }
+        public string FilterString { get; }
+        public string DisplayText { get; }
+    }
+
     public class GridColumn : Component
     {
         string fieldName = "", caption = "";
