@@ -173,3 +173,39 @@ CREATE TABLE IF NOT EXISTS LinkContactToUnitAccount (
   UnitAccountID integer NOT NULL REFERENCES UnitAccounts,
   PRIMARY KEY (ContactID, UnitAccountID)
 );
+
+-- An association's CC&Rs and the violation knowledge base (categories and items) they are
+-- linked to (frmCCRs and its Excel import, CCR.Save through SaveCCR).
+CREATE TABLE IF NOT EXISTS CCRs (
+  CCRID serial PRIMARY KEY,
+  ClientID integer NOT NULL,
+  Code varchar(50) NOT NULL,
+  Text text,
+  Comment text,
+  PageNumber varchar(20),
+  CreatedBy integer,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+CREATE TABLE IF NOT EXISTS KBCategories (
+  KBCatID serial PRIMARY KEY,
+  CategoryName varchar(100) NOT NULL,
+  KBCatType integer NOT NULL DEFAULT 0,
+  CreatedBy integer,
+  IsDeleted boolean
+);
+
+CREATE TABLE IF NOT EXISTS KBItems (
+  KBItemID serial PRIMARY KEY,
+  KBCatID integer NOT NULL REFERENCES KBCategories,
+  ItemName varchar(100) NOT NULL,
+  KBItemType integer NOT NULL DEFAULT 0,
+  RequiredAction text,
+  IsDeleted boolean
+);
+
+CREATE TABLE IF NOT EXISTS CCRAssignments (
+  CCRID integer NOT NULL,
+  ClientID integer NOT NULL,
+  KBItemID integer NOT NULL REFERENCES KBItems
+);

@@ -487,6 +487,10 @@ Public Class ExistingDelinquencyUnitItem
 			mIncludeCoupon = Value
 		End Set
 	End Property
+	''' <summary>The same with no process maximum given (0), which falls back to the most advanced order.</summary>
+	Public Function CalculateSendLetter(ByVal MostAdvancedDelStageDisplayOrder As Integer) As Boolean
+		Return CalculateSendLetter(MostAdvancedDelStageDisplayOrder, 0)
+	End Function
 	''' <summary>
 	''' An optional letter is sent only when this item sits at the highest stage order of its
 	''' process and that order is past the most advanced existing stage. It is also sent when

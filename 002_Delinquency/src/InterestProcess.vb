@@ -34,6 +34,9 @@ Public Class InterestProcess
     Public Enum CostCenterOptions
         UseCharge
         UseSelected
+        ' Names the 005 (Caliber) files use.
+        AllocatedCharge = UseCharge
+        SpecificCode = UseSelected
     End Enum
     Public Enum FeeTypes
         Fixed

@@ -1,4 +1,5 @@
 Imports System.Data.SqlClient
+Imports SortOrder = System.Windows.Forms.SortOrder
 
 Imports APApplicationLayer.Reflection
 Imports APClasses

@@ -15,6 +15,7 @@ Imports EmailLibrary
 Imports EmailLibrary.Classes
 Imports LoggingService
 Imports StaticObjects.Classes
+Imports Enums = AlmeVo.Enums
 
 ''' <summary>
 ''' Drives architectural requests through their stages. It creates requests, advances stages, runs
@@ -39,6 +40,8 @@ Public Class ArchitecturalProcessing
     Private mNewArcItem As ArchitecturalItem
     Private mActivePrinter As String = ""
     Private mOpenDocs As Boolean = False
+    ' Contacts whose letter went to the printer in the last PrintLetter run (for address labels).
+    Private mPrintedContactIDs As New List(Of Integer)
 
     Public Sub New(ByVal cnString As String, ByVal wsURL As String, ByVal cnType As Enums.ConnectionTypes)
         ' DT is created only once. Later instances reuse the first connection, whatever parameters
@@ -56,7 +59,7 @@ Public Class ArchitecturalProcessing
     Public Function AddNewArchitectural(ByVal iClientID As Integer,
                                         ByVal iUnitAccountID As Integer,
                                         ByVal UnitAccountNumber As String,
-                                        ByVal CurrentGroup As Group,
+                                        ByVal CurrentGroup As Common_Objects.Group,
                                         ByVal uCurUnit As Unit,
                                         ByVal CurUnitAccountID As Integer,
                                         ByVal userText As String,
@@ -433,7 +436,7 @@ Public Class ArchitecturalProcessing
 
             ' Only a newly created request opens the item form here.
             If Not bExists Then
-                Dim fArc As New Architectural.frmArchitectural(uap)
+                Dim fArc As New frmArchitectural(uap)
                 fArc.Client = Globals.gCore.CurrentClient
                 fArc.Unit = uCurUnit
                 fArc.UnitAccountID = CurUnitAccountID
@@ -1176,7 +1179,7 @@ Public Class ArchitecturalProcessing
 
                 ' A failed alert returns False before the board and management company alerts are
                 ' attempted.
-                If Not New AlertEngine(DT.ConnectionString, DT.URL, DT.ConnectionType).ProcessAlert(notifyAlert, True) Then
+                If Not New Alerts.AlertEngine(DT.ConnectionString, DT.URL, DT.ConnectionType).ProcessAlert(notifyAlert, True) Then
 
                     Return False
 
@@ -1246,7 +1249,7 @@ Public Class ArchitecturalProcessing
                     notifyAlert.AlertHTML = $"<p>{notifyAlert.AlertText}</p>{additionalInfo}"
                 End If
 
-                If Not New AlertEngine(DT.ConnectionString, DT.URL, DT.ConnectionType).ProcessAlert(notifyAlert, True) Then
+                If Not New Alerts.AlertEngine(DT.ConnectionString, DT.URL, DT.ConnectionType).ProcessAlert(notifyAlert, True) Then
 
                     Return False
 
@@ -1266,7 +1269,7 @@ Public Class ArchitecturalProcessing
                 notifyAlert.SourceID = ai.ID
                 notifyAlert.ClientID = ai.ClientID
 
-                If Not New AlertEngine(DT.ConnectionString, DT.URL, DT.ConnectionType).ProcessAlert(notifyAlert, True) Then
+                If Not New Alerts.AlertEngine(DT.ConnectionString, DT.URL, DT.ConnectionType).ProcessAlert(notifyAlert, True) Then
 
                     Return False
 
@@ -1968,7 +1971,7 @@ Public Class ArchitecturalProcessing
             mGroupID = GroupID
             Dim bIsAccountingModule = CType(gCore.GetObjectFromID(DataCore.Core.MainObjectTypes.Client, mClientID), Common_Objects.Client).MainModule = 1
 
-            Dim fActions As New Architectural.frmArcActions(arcS, True, bIsAccountingModule)
+            Dim fActions As New frmArcActions(arcS, True, bIsAccountingModule)
 
             If fActions.ShowDialog = Windows.Forms.DialogResult.Cancel Then Return False
 
@@ -2228,6 +2231,18 @@ Public Class ArchitecturalProcessing
             watch.Stop()
         End Try
 
+    End Function
+
+    ''' <summary>
+    ''' Sends one letter action in batch batchID (0 draws a fresh batch number), as a first print;
+    ''' printedContactIDs returns the contacts whose letter was printed.
+    ''' </summary>
+    Public Function PrintLetter(ByVal aa As ArcClasses.ArchitecturalAction, ByVal stp As ArcClasses.ArcStep, ByVal ArchitecturalID As Integer, ByVal batchID As Integer, ByRef eMsg As String,
+                                ByVal src As Violation.ViolationSources, ByRef pDocID As Integer, ByRef printedContactIDs As List(Of Integer)) As Boolean
+        mPrintedContactIDs = New List(Of Integer)
+        Dim ok As Boolean = PrintThisArchitectural(aa, ArchitecturalID, stp, batchID, eMsg, src, pDocID, False)
+        printedContactIDs = mPrintedContactIDs
+        Return ok
     End Function
 
     Private Function PrintThisArchitectural(aa As ArcClasses.ArchitecturalAction, ArchitecturalID As Integer, stp As ArcClasses.ArcStep,
@@ -2524,6 +2539,7 @@ Public Class ArchitecturalProcessing
                                                     ls2.TemplateID = stp.TemplateID
                                                     ls2.RefID = pDocID
                                                     ls2.Save(eMsg, DT.ConnectionString, DT.URL, DT.ConnectionType, SharedObjects.Globals.gUsr.RefID)
+                                                    mPrintedContactIDs.Add(sessionID)
                                                 End If
 
                                             Else

@@ -62,7 +62,7 @@ Partial Public Class DelinquencyProcessing
             Dim arPostingIDs = New ArrayList()
             Dim sql = String.Empty
 
-            sql = "EXEC LoadPostingCodes " & del.ClientID.iNull(1, True)
+            sql = "EXEC LoadPostingCodes " & iNull(del.ClientID, 1, True)
 
             If Not DT.SelectFill(sql, "PCS", dsPostingCodes, erMsg) Then Return False
 
@@ -89,12 +89,12 @@ Partial Public Class DelinquencyProcessing
             retDA = da
 
             Dim arBasis As AccountingBasis = AlmeVo.Enums.AccountingBasis.Accrual
-            If Not DT.SelectScalarInteger("SELECT ARBasis FROM Clients WHERE ClientID = " & del.ClientID.iNull(1, True), arBasis, erMsg) Then Return False
+            If Not DT.SelectScalarInteger("SELECT ARBasis FROM Clients WHERE ClientID = " & iNull(del.ClientID, 1, True), arBasis, erMsg) Then Return False
 
             For Each df As DelinquencyFee In ds.DelinquencyFees
                 If ds.AssessFine Then
                     ' Only the first matching posting code row is used.
-                    Dim dra() As DataRow = dsPostingCodes.Tables("PCS").Select("PostingCodeID = " & df.PostingCodeID.iNull(1, True))
+                    Dim dra() As DataRow = dsPostingCodes.Tables("PCS").Select("PostingCodeID = " & iNull(df.PostingCodeID, 1, True))
 
                     For i As Integer = 0 To dra.Length - 1
                         Dim dr As DataRow = dra(i)

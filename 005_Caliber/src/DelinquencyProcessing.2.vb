@@ -65,7 +65,7 @@ Partial Public Class DelinquencyProcessing
                     ' step ends the client with False; closes already done are not reversed by
                     ' this method.
                     If xNullFunctions.bNull(r("AutoClose"), 0, True) Then
-                        Dim da As New DelinquencyAction(xNullFunctions.iNull(r("DelinquencyID"), 0, True), 0)
+                        Dim da As New DelinquencyAction(CInt(xNullFunctions.iNull(r("DelinquencyID"), 0, True)), 0)
                         da.Action = "Auto close delinquency process. Balance of $0.00"
                         da.ActionDate = Date.Today
                         If Not da.Save(erMsg, DT) Then

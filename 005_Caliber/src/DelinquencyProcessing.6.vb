@@ -66,7 +66,7 @@ Partial Public Class DelinquencyProcessing
             ' The key must match the procedure's table parameter name, and dt's single integer ID
             ' column is the shape it receives.
             t.Add("@UnitAccountIDs", dt)
-            If (Globals.DT.ExecuteSPFillWithTableInputs(t, New List(Of OleDb.OleDbParameter).ToArray, "GetDelinquencyLetterRecipientsForUnitAccounts", ds, pMessage)) Then
+            If (Globals.DT.ExecuteSPFillWithTableInputs(t, (New List(Of OleDb.OleDbParameter)).ToArray, "GetDelinquencyLetterRecipientsForUnitAccounts", ds, pMessage)) Then
                 For Each delinquencyUnit As IDictionary(Of String, Object) In delinquencyUnits
                     ' A unit account with no row in the first result table has no letter
                     ' recipients.

@@ -660,7 +660,7 @@ Partial Public Class DelinquencyProcessing
                                 If Not DT.SelectFill(sqlDelinquency, "AR", dsDelinquency, dataMessageDelinquency) Then
 
                                     Dim pe As New ErrorReporting.PrintErrors
-                                    pe.LogPrintError(ObjectTypes.Delinquency, 0, ErrorReporting.Enums.PrintingErrors.UnableToCreateRecipient, dataMessageDelinquency, , gUsr.RefID, DT)
+                                    pe.LogPrintError(ObjectTypes.Delinquency, 0, ErrorReporting.Enums.PrintingErrors.UnableToCreateRecipient, dataMessageDelinquency, "", gUsr.RefID, DT)
                                 Else
                                     If dsDelinquency.Tables("AR") IsNot Nothing Then
                                         For Each r As DataRow In dsDelinquency.Tables("AR").Rows
@@ -1071,7 +1071,7 @@ Partial Public Class DelinquencyProcessing
 
                 'finally clean up single step delinquencies marked singlestep and noStages with no quarterly delinquencies, these will be spring cleaning deliquencies not necessary
                 Sql = "EXEC [CleanUpSingleStepDelinquencies]"
-                DT.ExecuteSQL(Sql, , Nothing)
+                DT.ExecuteSQL(Sql, "", Nothing)
                 If SuperAdvanceSqls.Count > 0 Then
                     If Not DT.ExecuteMultiple(SuperAdvanceSqls, erMsg) Then Return False
                 End If

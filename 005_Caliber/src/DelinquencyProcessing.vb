@@ -47,6 +47,9 @@ Partial Public Class DelinquencyProcessing
     Private ReadOnly mDelinquencyResultLock As Object = New Object()
 
     Private Const cMaxDelinquencyParallelism As Integer = 10
+    ' Shared by the clients of one run (RunDelinquencyGrouped counts them up with Interlocked).
+    Private mClientsStarted As Integer = 0
+    Private mDelinquencyNumber As Integer = 1
 
     Public Event ClientProcessingProgress As ClientProcessingProgressEventHandler
 
@@ -110,6 +113,8 @@ Partial Public Class DelinquencyProcessing
                 Dim currentDPNumber As Integer = 1
 
                 Dim totalNumberOfClients As Integer = 0
+                mClientsStarted = totalNumberOfClients
+                mDelinquencyNumber = currentDPNumber
 
                 Dim clientIds As New List(Of Integer)
 
@@ -136,6 +141,13 @@ Partial Public Class DelinquencyProcessing
 
                                                                  reqData.Dt = processDS
                                                                  reqData.IntClientID = clAccntID
+                                                                 reqData.Processes = pcoll
+                                                                 reqData.PostingDate = PostingDate
+                                                                 reqData.LateFeeDate = lateFeeCutOffDate
+                                                                 reqData.SelectedStages = arSelectedStages
+                                                                 reqData.RunInterest = bRunInterestProcess
+                                                                 reqData.IncludedTAccts = arIncludedTransAccounts
+                                                                 reqData.IncludePriorOwners = bIncludePriorowners
 
                                                                  ProcessClient(reqData)
 
@@ -282,6 +294,40 @@ Partial Public Class DelinquencyProcessing
             Return True
         End Using
     End Function
+
+    ''' <summary>
+    ''' Runs the delinquency process for reqData.IntClientID: reports progress, runs the grouped
+    ''' process on the client's own copies of the processes and returns the client's units in
+    ''' reqData.ClientDelinquencyProcess (empty when none). A failure sets Success False and ErrMsg.
+    ''' </summary>
+    Private Sub ProcessClient(ByVal reqData As ClientProcessingRequiredData)
+        Try
+            Dim clientID As Integer = reqData.IntClientID
+            RaiseEvent ClientProcessingProgress(reqData.ArClientIds.IndexOf(clientID) + 1, reqData.ClientCount, clientID, GetClientNameForProgress(clientID))
+
+            Dim clientProcesses As ArrayList = BuildClientProcessDefinitions(reqData.Processes)
+            Dim clientResults As New ConcurrentDictionary(Of Integer, Delinquency.ClientDelinquencyUnits)
+            Dim erMsg As String = ""
+            If Not RunDelinquencyGrouped(clientID, mClientsStarted, reqData.ClientCount, clientProcesses, reqData.Dt, reqData.PostingDate, reqData.LateFeeDate, mDelinquencyNumber, clientResults,
+                                         reqData.SelectedStages, reqData.RunInterest, reqData.IncludedTAccts, reqData.IncludePriorOwners, erMsg) Then
+                reqData.Success = False
+                reqData.ErrMsg = erMsg
+            End If
+
+            Dim units As Delinquency.ClientDelinquencyUnits = Nothing
+            If Not clientResults.TryGetValue(clientID, units) Then
+                units = New Delinquency.ClientDelinquencyUnits
+                units.ClientID = clientID
+            End If
+            reqData.ClientDelinquencyProcess = units
+        Catch ex As Exception
+            reqData.Success = False
+            reqData.ErrMsg = ex.Message
+            If reqData.ClientDelinquencyProcess Is Nothing Then
+                reqData.ClientDelinquencyProcess = New Delinquency.ClientDelinquencyUnits
+            End If
+        End Try
+    End Sub
 
     ''' <summary>
     ''' Returns a new list with one CloneForConcurrentUse copy per process, in the same order.

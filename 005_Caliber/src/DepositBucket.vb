@@ -257,7 +257,7 @@ Public Class ClientBucket
         End Get
         Set(ByVal value As Integer)
             mClientID = value
-            mClientLastClosingDate = SharedObjects.Globals.CCSettings.GetLastClosingDate(mClientID)
+            mClientLastClosingDate = SharedObjects.Globals.CCSettings.GetLastClosingDate(mClientID, Enums.ClosingTypes.AR)
         End Set
     End Property
 

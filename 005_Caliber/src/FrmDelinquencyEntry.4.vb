@@ -359,7 +359,7 @@ Partial Public Class FrmDelinquencyEntry
             ' The calendar opens only for date cells that are not read-only.
             If e.ColumnIndex = dgMain.Columns.IndexOf(colDelinquencyDate) And _
                 dgMain.Rows(e.RowIndex).Cells(e.ColumnIndex).ReadOnly = False Then
-                Dim p As New AP.frmCalendar
+                Dim p As New APVBCheckPrinting.frmCalendar
                 ' Today is used when the cell is empty or does not hold a date.
                 Dim HoldDate As Date = Today
                 Dim r As Rectangle = dgMain.GetCellDisplayRectangle(e.ColumnIndex, e.RowIndex, True)

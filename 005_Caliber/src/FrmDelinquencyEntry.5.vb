@@ -249,6 +249,16 @@ Partial Public Class FrmDelinquencyEntry
 
     End Sub
 
+    ' The posting worker: the grouped post runs PostEntriesGroupedThreaded off the UI thread, and
+    ' ends in PostFinished, back on the UI thread, which closes the status dialog.
+    Private Sub bw_PostEntries(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+        PostEntriesGroupedThreaded()
+    End Sub
+
+    Private Sub bw_PostEntriesCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+        PostFinished()
+    End Sub
+
     Private Sub PostFinished()
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod, "Delinquency.Enter Account Delinquencies", False)
         Dim sw = Stopwatch.StartNew()

@@ -25,7 +25,7 @@ Partial Class frmMCBAREntry
         Me.Label1 = New System.Windows.Forms.Label()
         Me.dtpPostingDate = New ControlsLib.BMDatePicker()
         Me.Label2 = New System.Windows.Forms.Label()
-        Me.cboPostingCodes = New DevExpress.XtraEditors.ComboBox()
+        Me.cboPostingCodes = New DevExpress.XtraEditors.ComboBoxEdit()
         Me.Label3 = New System.Windows.Forms.Label()
         Me.txtAmount = New DevExpress.XtraEditors.TextEdit()
         Me.txtRefNumber = New DevExpress.XtraEditors.TextEdit()
@@ -36,9 +36,9 @@ Partial Class frmMCBAREntry
         Me.btnCancel = New ControlsLib.DJButton()
         Me.btnSaveExit = New ControlsLib.DJButton()
         Me.btnSaveNew = New ControlsLib.DJButton()
-        Me.cboPaymentType = New DevExpress.XtraEditors.ComboBox()
+        Me.cboPaymentType = New DevExpress.XtraEditors.ComboBoxEdit()
         Me.Label7 = New System.Windows.Forms.Label()
-        Me.cmbCostCenter = New DevExpress.XtraEditors.ComboBox()
+        Me.cmbCostCenter = New DevExpress.XtraEditors.ComboBoxEdit()
         Me.Label9 = New System.Windows.Forms.Label()
         Me.pd1 = New System.Windows.Forms.PrintDialog()
         Me.bwLoadTransactions = New System.ComponentModel.BackgroundWorker()
@@ -376,7 +376,7 @@ Partial Class frmMCBAREntry
     Private WithEvents Label1 As System.Windows.Forms.Label
     Private WithEvents dtpPostingDate As ControlsLib.BMDatePicker
     Private WithEvents Label2 As System.Windows.Forms.Label
-    Private WithEvents cboPostingCodes As DevExpress.XtraEditors.ComboBox
+    Private WithEvents cboPostingCodes As DevExpress.XtraEditors.ComboBoxEdit
     Private WithEvents Label3 As System.Windows.Forms.Label
     Private WithEvents txtAmount As DevExpress.XtraEditors.TextEdit
     Private WithEvents txtRefNumber As DevExpress.XtraEditors.TextEdit
@@ -387,9 +387,9 @@ Partial Class frmMCBAREntry
     Private WithEvents btnCancel As ControlsLib.DJButton
     Private WithEvents btnSaveExit As ControlsLib.DJButton
     Private WithEvents btnSaveNew As ControlsLib.DJButton
-    Private WithEvents cboPaymentType As DevExpress.XtraEditors.ComboBox
+    Private WithEvents cboPaymentType As DevExpress.XtraEditors.ComboBoxEdit
     Private WithEvents Label7 As System.Windows.Forms.Label
-    Private WithEvents cmbCostCenter As DevExpress.XtraEditors.ComboBox
+    Private WithEvents cmbCostCenter As DevExpress.XtraEditors.ComboBoxEdit
     Private WithEvents Label9 As System.Windows.Forms.Label
     Private WithEvents pd1 As System.Windows.Forms.PrintDialog
     Private WithEvents bwLoadTransactions As System.ComponentModel.BackgroundWorker

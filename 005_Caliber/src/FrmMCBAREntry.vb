@@ -59,10 +59,10 @@ Public Class frmMCBAREntry
     Private Delegate Sub DEL_SetMLTextBoxText(txt As BMMultiLineTextBox, sText As String)
     Private Delegate Function DEL_GetTextBoxText(txt As DJTextBox) As String
     Private Delegate Function DEL_GetTextEditText(txt As DevExpress.XtraEditors.TextEdit) As String
-    Private Delegate Function DEL_GetComboBoxSelectedItem(cbo As DevExpress.XtraEditors.ComboBox) As Object
+    Private Delegate Function DEL_GetComboBoxSelectedItem(cbo As DevExpress.XtraEditors.ComboBoxEdit) As Object
     Private Delegate Sub DEL_SetCheckBoxCheck(chk As TGCheckBox, bChecked As Boolean)
     Private Delegate Sub DEL_SetRadioButtonCheck(rdo As System.Windows.Forms.RadioButton, bChecked As Boolean)
-    Private Delegate Sub DEL_SetComboBoxSelectedIndex(cbo As DevExpress.XtraEditors.ComboBox, iSelectedIndex As Integer)
+    Private Delegate Sub DEL_SetComboBoxSelectedIndex(cbo As DevExpress.XtraEditors.ComboBoxEdit, iSelectedIndex As Integer)
     Private Delegate Sub DEL_ClearDGRows(ByVal dg As System.Windows.Forms.DataGridView)
     Private Delegate Sub DEL_CreateDGRow(ByVal dg As System.Windows.Forms.DataGridView, ByRef dgvr As System.Windows.Forms.DataGridViewRow, ByVal obj() As Object)
     Private Delegate Function DEL_GetDGRowCount(ByVal dg As System.Windows.Forms.DataGridView) As Integer
@@ -198,7 +198,7 @@ Public Class frmMCBAREntry
 
     End Function
 
-    Private Function GetComboBoxSelectedItem_THREADSAFE(cbo As DevExpress.XtraEditors.ComboBox) As Object
+    Private Function GetComboBoxSelectedItem_THREADSAFE(cbo As DevExpress.XtraEditors.ComboBoxEdit) As Object
 
         If cbo.InvokeRequired() Then
             Dim d As New DEL_GetComboBoxSelectedItem(AddressOf GetComboBoxSelectedItem_THREADSAFE)
@@ -241,7 +241,7 @@ Public Class frmMCBAREntry
 
     End Sub
 
-    Private Sub SetComboBoxSelectedIndex_THREADSAFE(cbo As DevExpress.XtraEditors.ComboBox, iSelectedIndex As Integer)
+    Private Sub SetComboBoxSelectedIndex_THREADSAFE(cbo As DevExpress.XtraEditors.ComboBoxEdit, iSelectedIndex As Integer)
         If cbo.InvokeRequired() Then
             Dim d As New DEL_SetComboBoxSelectedIndex(AddressOf SetComboBoxSelectedIndex_THREADSAFE)
             cbo.Invoke(d, New Object() {cbo, iSelectedIndex})
@@ -496,7 +496,7 @@ Public Class frmMCBAREntry
         End If
     End Sub
 
-    Public Sub SetSelectedIndexThreadSafe(ByVal control As DevExpress.XtraEditors.ComboBox, ByVal selectedIndex As Integer)
+    Public Sub SetSelectedIndexThreadSafe(ByVal control As DevExpress.XtraEditors.ComboBoxEdit, ByVal selectedIndex As Integer)
         If control.InvokeRequired Then
             control.Invoke(New Action(Sub() control.SelectedIndex = selectedIndex))
         Else

@@ -107,7 +107,7 @@ Public Class FrmManageMaintStatuses
     End Sub
 
     Private Sub FrmManageMaintStatuses_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles Me.Paint
-        Functions.PaintGradient(Me.ClientRectangle, e, GradientTypes.Vertical)
+        ThemeTools.Functions.PaintGradient(Me.ClientRectangle, e, ThemeTools.Functions.GradientTypes.Vertical)
     End Sub
 
 #End Region

@@ -83,7 +83,7 @@ Public Class FrmStatementLayout
         g.FillRectangle(Brushes.White, New RectangleF(0, 0, bmpStatement.Width, bmpStatement.Height))
         Dim li As LayoutItem
         For Each li In arLI
-            g.DrawString(li.DataText, li.DataFont, Brushes.Black, CType(li.DataTextPoint((idelta)), Drawing.PointF))
+            g.DrawString(li.DataText, li.DataFont, Brushes.Black, CType(li.DataTextPoint((idelta)), System.Drawing.PointF))
         Next
         pbStatement.Image = bmpStatement
 
@@ -243,8 +243,8 @@ Public Class FrmStatementLayout
         arLI = New ArrayList
         mRecAddrLI = New LayoutItem
         mRecAddrLI.DataText = "Recipient Name" + vbCrLf + "Recipient Address 1" + vbCrLf + "City, State Zip"
-        mRecAddrLI.DataFont = New Drawing.Font("Arial", mStatementAdjustments.RecFont + mFontDiff, FontStyle.Regular)
-        Dim m As Drawing.SizeF = mGraphics.MeasureString(mRecAddrLI.DataText, mRecAddrLI.DataFont, 850)
+        mRecAddrLI.DataFont = New System.Drawing.Font("Arial", mStatementAdjustments.RecFont + mFontDiff, FontStyle.Regular)
+        Dim m As System.Drawing.SizeF = mGraphics.MeasureString(mRecAddrLI.DataText, mRecAddrLI.DataFont, 850)
         ' Preview position is the fixed default plus the saved offset. RecLeftRight 15 and
         ' RecUpDown -10 give (75, 180).
         Dim p As New Point((mRecDefaultLeft + mStatementAdjustments.RecLeftRight), (mRecDefaultTop + mStatementAdjustments.RecUpDown))
@@ -252,7 +252,7 @@ Public Class FrmStatementLayout
         mRecAddrLI.CalculateRectangleLowRes(mPnl, mGraphics)
         mRetAddrLI = New LayoutItem
         mRetAddrLI.DataText = "Return To Name" + vbCrLf + "Return Address 1" + vbCrLf + "Return Address 2" + vbCrLf + "Return Address City, State, Zip" + vbCrLf + "Return Address Phone"
-        mRetAddrLI.DataFont = New Drawing.Font("Arial", mStatementAdjustments.RetFont + mFontDiff, FontStyle.Regular)
+        mRetAddrLI.DataFont = New System.Drawing.Font("Arial", mStatementAdjustments.RetFont + mFontDiff, FontStyle.Regular)
         m = mGraphics.MeasureString(mRetAddrLI.DataText, mRetAddrLI.DataFont, 850)
         p = New Point((mRetDefaultLeft + mStatementAdjustments.RetLeftRight), (mRetDefaultTop + mStatementAdjustments.RetUpDown))
         mRetAddrLI.Location = p
@@ -268,7 +268,7 @@ Public Class FrmStatementLayout
         ' raise this event early, and the null check skips them.
         If mRetAddrLI IsNot Nothing Then
             ' The font spin range is 3 to 100, so preview fonts run from 6 to 103 points.
-            mRetAddrLI.DataFont = New Drawing.Font("Arial", ndRetFont.Value + mFontDiff)
+            mRetAddrLI.DataFont = New System.Drawing.Font("Arial", ndRetFont.Value + mFontDiff)
             Dim p As New Point(mRetDefaultLeft + xNullFunctions.iNull(ndRetLeftRight.Value, 0, True), mRetDefaultTop + xNullFunctions.iNull(ndRetUpDown.Value, 0, True))
             mRetAddrLI.Location = p
             mRetAddrLI.CalculateRectangleLowRes(mPnl, mGraphics)
@@ -278,7 +278,7 @@ Public Class FrmStatementLayout
     Private Sub ndRecLeftRight_EditValueChanged(sender As Object, e As EventArgs) Handles ndRecUpDown.EditValueChanged, ndRecLeftRight.EditValueChanged, ndRecFont.EditValueChanged
         If mRecAddrLI IsNot Nothing Then
             ' This mirrors the return-address handler and uses the recipient defaults.
-            mRecAddrLI.DataFont = New Drawing.Font("Arial", ndRecFont.Value + mFontDiff)
+            mRecAddrLI.DataFont = New System.Drawing.Font("Arial", ndRecFont.Value + mFontDiff)
             Dim p As New Point(mRecDefaultLeft + xNullFunctions.iNull(ndRecLeftRight.Value, 0, True), mRecDefaultTop + xNullFunctions.iNull(ndRecUpDown.Value, 0, True))
             mRecAddrLI.Location = p
             mRecAddrLI.CalculateRectangleLowRes(mPnl, mGraphics)

@@ -355,12 +355,12 @@ Partial Module Functions
         End If
         'If the LogoSource is 0, retrieve the logo from CO.Logo, else get it from CL.Logo
         Dim FileName As String = ""
-        Dim logo As Drawing.Bitmap = Nothing
+        Dim logo As System.Drawing.Bitmap = Nothing
         If bDemoData = True Then
             FileName = "demo_logo.jpg"
             ' Manifest resource names carry the root namespace as a prefix, so this lookup relies
             ' on gAppName matching it.
-            logo = New Drawing.Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(gAppName & ".Logo_trans.gif"))
+            logo = New System.Drawing.Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(gAppName & ".Logo_trans.gif"))
         Else
             ' There is one file per source, e.g. LogoSource 7 saves as 7_logo.jpg. Demo output has
             ' its own name so it never replaces a real logo.
@@ -392,7 +392,7 @@ Partial Module Functions
                 End If
             End If
             Try
-                Dim bmp As New Drawing.Bitmap(New Drawing.Bitmap(logo))
+                Dim bmp As New System.Drawing.Bitmap(New System.Drawing.Bitmap(logo))
                 bmp.Save(gUserSettingsPath + "PicRecs\" + FileName, Imaging.ImageFormat.Jpeg)
             Catch ex As Exception
                 'Unable to save JPeg because original Bitmap might have reached end of life.
@@ -415,19 +415,19 @@ Partial Module Functions
         End If
 
         Dim FileName As String = ""
-        Dim sig As Drawing.Bitmap = Nothing
+        Dim sig As System.Drawing.Bitmap = Nothing
         Dim nH As Integer = 0
         Dim nW As Integer = 0
         Dim bSaveOK As Boolean = True
 
         If bDemoData = True Then
             FileName = "demo_sig.jpg"
-            sig = New Drawing.Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(gAppName & ".RodEOman.gif"))
+            sig = New System.Drawing.Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(gAppName & ".RodEOman.gif"))
         Else
             FileName = CStr(ManagerID) & "_sig.jpg"
             Try
                 ' Any failure getting the signature leaves sig Nothing.
-                sig = New Drawing.Bitmap(GetUserSignatureFromID(CInt(xNullFunctions.iNull(ManagerID, 0, True))))
+                sig = New System.Drawing.Bitmap(GetUserSignatureFromID(CInt(xNullFunctions.iNull(ManagerID, 0, True))))
             Catch
             End Try
         End If
@@ -483,20 +483,20 @@ Partial Module Functions
         ' and LocY both 0 gets no image, and the function returns True.
         If (UnitID > 0 And (LocX > 0 Or LocY > 0)) Or (UnitID = 0) Then
             Dim FileName As String
-            Dim platImg As Drawing.Bitmap = Nothing
+            Dim platImg As System.Drawing.Bitmap = Nothing
             Dim PolyDef As String = ""
             If bDemoData = True Then
                 FileName = "demo_vplat.jpg"
-                platImg = New Drawing.Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(gAppName & ".vPlat.bmp"))
+                platImg = New System.Drawing.Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(gAppName & ".vPlat.bmp"))
                 PolyDef = "0|42,22|41,28|44,50|81,50|83,21"
             Else
                 ' Group, unit and violation all go into the name, so each violation's plat is
                 ' saved to its own file.
                 FileName = xNullFunctions.iNull(GroupCode, 0, True) & "_" & GroupID & "_" & xNullFunctions.iNull(UnitID, 0, True) & "_" & ViolationID & "_plat.jpg"
-                Dim bmp As Drawing.Bitmap = GetGroupPlatFromID(GroupID)
+                Dim bmp As System.Drawing.Bitmap = GetGroupPlatFromID(GroupID)
                 ' With no plat for the group, nothing is inserted and True is returned.
                 If bmp IsNot Nothing Then
-                    platImg = New Drawing.Bitmap(bmp)
+                    platImg = New System.Drawing.Bitmap(bmp)
                     ' A unit's polygon takes precedence over a common area's. With neither,
                     ' PolyDef stays empty and only the marker is drawn.
                     If UnitID > 0 Then
@@ -509,10 +509,10 @@ Partial Module Functions
                 End If
             End If
             If platImg IsNot Nothing Then
-                Dim g As Drawing.Graphics = Drawing.Graphics.FromImage(platImg)
+                Dim g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(platImg)
                 Dim bRoundPoly As Boolean = False
-                Dim PolyPoints() As Drawing.Point = Nothing
-                Dim r As New Drawing.Rectangle
+                Dim PolyPoints() As System.Drawing.Point = Nothing
+                Dim r As New System.Drawing.Rectangle
                 If PolyDef <> "" Then
                     ' PolyDef is an optional "0|" (polygon) or "1|" (ellipse) prefix followed by
                     ' x,y pairs split by "|". The demo value gives five points drawn as a polygon.
@@ -525,7 +525,7 @@ Partial Module Functions
                     Dim Points() As String = PolyDef.Split("|"c)
                     For i As Integer = 0 To Points.Length - 1
                         Dim p() As String = Points(i).Split(","c)
-                        Dim pn As New Drawing.Point(CInt(p(0)), CInt(p(1)))
+                        Dim pn As New System.Drawing.Point(CInt(p(0)), CInt(p(1)))
                         If PolyPoints Is Nothing Then
                             ReDim PolyPoints(0)
                         Else
@@ -538,11 +538,11 @@ Partial Module Functions
                         If bRoundPoly = True Then
                             ' An alpha of 50 out of 255 keeps the blue fill see-through so the
                             ' plat shows under it. The ellipse fills the bounding rectangle r.
-                            g.FillEllipse(New Drawing.SolidBrush(Drawing.Color.FromArgb(50, 0, 0, 255)), r)
-                            g.DrawEllipse(New Drawing.Pen(Drawing.Color.Black, 2), r)
+                            g.FillEllipse(New System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(50, 0, 0, 255)), r)
+                            g.DrawEllipse(New System.Drawing.Pen(System.Drawing.Color.Black, 2), r)
                         Else
-                            g.FillPolygon(New Drawing.SolidBrush(Drawing.Color.FromArgb(50, 0, 0, 255)), PolyPoints)
-                            g.DrawPolygon(New Drawing.Pen(Drawing.Color.Black, 2), PolyPoints)
+                            g.FillPolygon(New System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(50, 0, 0, 255)), PolyPoints)
+                            g.DrawPolygon(New System.Drawing.Pen(System.Drawing.Color.Black, 2), PolyPoints)
                         End If
                     End If
                 End If
@@ -550,12 +550,12 @@ Partial Module Functions
                 ' is cropped with it.
                 PaintThisBlip(g, LocX, LocY, True)
 
-                Dim imgTrimmed As Drawing.Bitmap = Nothing
+                Dim imgTrimmed As System.Drawing.Bitmap = Nothing
                 ' r stays the empty Rectangle when PolyDef is empty, and then the whole plat is
                 ' kept. Otherwise r must lie inside platImg, because GetPixel throws outside its
                 ' bounds. iRow runs over x and iCol over y.
                 If r <> Nothing Then
-                    imgTrimmed = New Drawing.Bitmap(r.Width, r.Height)
+                    imgTrimmed = New System.Drawing.Bitmap(r.Width, r.Height)
                     For iRow As Integer = 0 To imgTrimmed.Width - 1
                         For iCol As Integer = 0 To imgTrimmed.Height - 1
                             imgTrimmed.SetPixel(iRow, iCol, platImg.GetPixel(iRow + r.X, iCol + r.Y))

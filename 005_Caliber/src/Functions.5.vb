@@ -356,6 +356,43 @@ Partial Module Functions
 
         Return True
     End Function
+
+    ''' <summary>
+    ''' Prints the archived documents again on the printer chosen in pd (the default printer when
+    ''' pd is Nothing). A document missing from the archive is reported and skipped.
+    ''' </summary>
+    Public Sub Reprint(ByVal arPDocIDs As ArrayList, ByVal pd As PrintDialog)
+        Dim erMsg As String = ""
+        Dim printerName As String = If(pd IsNot Nothing, pd.PrinterSettings.PrinterName, New Printing.PrinterSettings().PrinterName)
+        If Not IO.Directory.Exists(gUserSettingsPath & "temp") Then IO.Directory.CreateDirectory(gUserSettingsPath & "temp")
+        For Each pdid As Integer In arPDocIDs
+            Dim b() As Byte = Nothing
+            If Not DT.DownloadObject(b, "PrintedDocuments", "PDocID", "DocBLOB", iNull(pdid, 0, True), erMsg) OrElse b Is Nothing Then
+                MsgBox(If(erMsg <> "", erMsg, "This letter is not available in the archive."), MsgBoxStyle.Exclamation, gBrandName)
+                Continue For
+            End If
+            Dim fName As String = gUserSettingsPath & "temp\reprint_" & pdid & "_" & Now.Ticks & ".pdf"
+            IO.File.WriteAllBytes(fName, b)
+            Dim viewer As New DevExpress.XtraPdfViewer.PdfViewer()
+            viewer.LoadDocument(fName)
+            viewer.ShowPrintStatusDialog = False
+            Dim settings As New DevExpress.Pdf.PdfPrinterSettings()
+            settings.Settings.PrinterName = printerName
+            viewer.Print(settings)
+            viewer.CloseDocument()
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The rectangle that bounds the polygon's points, kept inside the image.
+    ''' </summary>
+    Public Function GetPolyRect(ByVal points() As System.Drawing.Point, ByVal img As System.Drawing.Image) As System.Drawing.Rectangle
+        If points Is Nothing OrElse points.Length = 0 Then Return System.Drawing.Rectangle.Empty
+        Dim minX As Integer = points.Min(Function(p) p.X), minY As Integer = points.Min(Function(p) p.Y)
+        Dim r As New System.Drawing.Rectangle(minX, minY, points.Max(Function(p) p.X) - minX, points.Max(Function(p) p.Y) - minY)
+        If img IsNot Nothing Then r.Intersect(New System.Drawing.Rectangle(0, 0, img.Width, img.Height))
+        Return r
+    End Function
     Public Function ViewThisLetter(ByVal templateID As Integer, ByVal refID As Integer, ByVal refType As ObjectTypes, ByVal ExistingDocID As Integer) As Boolean
         Dim erMsg As String = ""
         Dim ds As New DataSet

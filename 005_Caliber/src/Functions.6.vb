@@ -235,8 +235,8 @@ Partial Module Functions
 
     End Sub
 
-    Public Function DatasetXML(ByVal ds As DataSet) As Xml.XmlDocument
-        Dim Doc As New Xml.XmlDocument
+    Public Function DatasetXML(ByVal ds As DataSet) As System.Xml.XmlDocument
+        Dim Doc As New System.Xml.XmlDocument
         Dim strWriter As New StringWriter()
         Dim xmlDestWriter As New XmlTextWriter(strWriter)
         Dim xmlString As String

@@ -296,7 +296,7 @@ Partial Module Functions
         OpenDocumentInWord([file])
 
         'Show ViewEditDoc Dialog
-        Dim dlgEditDoc As New frmViewEditDocument([file])
+        Dim dlgEditDoc As New CaliberPrinting.frmViewEditDocument([file])
 
         ' The dialog can ask for the document to be closed and reopened in Word while it is still
         ' showing.

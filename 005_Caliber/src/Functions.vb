@@ -25,11 +25,11 @@ Partial Module Functions
     Public Declare Function FindWindow Lib "User32.dll" Alias "FindWindowA" (ByVal lpClassName As String, ByVal lpWindowName As String) As IntPtr
     Public Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hwnd As IntPtr, ByVal wMsg As Int32, ByVal wParam As Int32, ByVal lParam As Int32) As Int32
 
-    Public Event DocumentMerged(sender As Object, e As MergeEventArgs)
+    Public Event DocumentMerged As DocumentMergedEventHandler
     ''' <summary>
     ''' Raised when the Convert Templates utility changes the status of a template.
     ''' </summary>
-    Public Event ConvertTemplateStatusChanged(sender As Object, e As ConvertTemplateStatusChangedEventArgs)
+    Public Event ConvertTemplateStatusChanged As ConvertTemplateStatusChangedEventHandler
 
     Public bCancelLabels As Boolean = False
 

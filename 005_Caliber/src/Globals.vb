@@ -467,4 +467,38 @@ Module Globals
 
 #End Region
 
+    ' The program's files call these through this Globals module while they stand in
+    ' SharedObjects.Globals (gUsr, Favicon) and AlmeVo.Globals (gBrandName); each hands the call on.
+    Friend Property gUsr As SharedObjects.Usr
+        Get
+            Return SharedObjects.Globals.gUsr
+        End Get
+        Set(value As SharedObjects.Usr)
+            SharedObjects.Globals.gUsr = value
+        End Set
+    End Property
+
+    Friend ReadOnly Property Favicon As System.Drawing.Icon
+        Get
+            Return SharedObjects.Globals.Favicon
+        End Get
+    End Property
+
+    Friend Property gBrandName As String
+        Get
+            Return AlmeVo.Globals.gBrandName
+        End Get
+        Set(value As String)
+            AlmeVo.Globals.gBrandName = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The PostingCodeType number of a finance charge fee on company billing (MCB) transactions, which
+    ''' carry 0 for invoices and 1 for payments (frmMCBTransactionAccount.3). Not a nested
+    ''' PostingCodeTypes class: a module's members reach the whole namespace, and that name would hide
+    ''' AlmeVo.Enums.PostingCodeTypes from every file.
+    ''' </summary>
+    Public Const iFinanceChargePostingCodeType As Integer = 2
+
 End Module

@@ -72,7 +72,7 @@ Public Class PendingDepositsCollection
                 Dim sql As String = ""
                 Dim dateResult As String = ""
                 Dim postingDate As Date = paymentPostingDate
-                sql = "EXEC GetCorrectPostingDateForCharge " & xNullFunctions.iNull(Me.ARTransChargeID) & ", " & xNullFunctions.dNull(paymentPostingDate) & ", " & xNullFunctions.dNull(SharedObjects.Globals.CCSettings.GetLastClosingDate(ClientID))
+                sql = "EXEC GetCorrectPostingDateForCharge " & xNullFunctions.iNull(Me.ARTransChargeID) & ", " & xNullFunctions.dNull(paymentPostingDate) & ", " & xNullFunctions.dNull(SharedObjects.Globals.CCSettings.GetLastClosingDate(ClientID, AlmeVo.Enums.ClosingTypes.AR))
                 Globals.DT.SelectScalarObject(sql, postingDate, "d", dateResult)
                 Me.PostingDate = postingDate
             End Sub

@@ -55,7 +55,7 @@ Public Class ReportGroupMgmt
                 Dim frmRunReportGroup As New Reports.frmRunReportGroup(arVisibleClients, gcore.Clients.GetAllClients, True)
                 If frmRunReportGroup.ShowDialog() = Windows.Forms.DialogResult.Cancel Then Return True
 
-                Dim arClients As Windows.Forms.ComboBox.ObjectCollection = frmRunReportGroup.Clients
+                Dim arClients As ArrayList = frmRunReportGroup.Clients
                 Dim frmReportOptions As New frmReportOptions(True, False, False, False, False, False, False)
                 frmReportOptions.StartPosition = Windows.Forms.FormStartPosition.CenterScreen
                 Dim bUseCondensedCurrencyFormatting As Boolean = frmReportOptions.UseCondensedCurrencyFormatting

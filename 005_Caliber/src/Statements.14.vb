@@ -19,7 +19,7 @@ Partial Public Class Statements
             ' The inner Catch reports build errors through eMsg and a False return; the outer one
             ' logs and rethrows anything else.
             Try
-                Dim drw As Data.DataRow = Nothing
+                Dim drw As System.Data.DataRow = Nothing
                 Dim drwTAcct As DataRow
 
                 ' True by default; only the zero-balance and range checks clear it.

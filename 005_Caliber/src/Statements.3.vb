@@ -31,9 +31,9 @@ Partial Public Class Statements
                 ' is dropped. When account numbers have been run, the extension is appended
                 ' directly; otherwise a hyphen joins them. So "1001" with an extension "02"
                 ' gives "100102" or "1001-02".
-                strAcctNum = AcctNum & IIf(Not CurBank.RemoveTAcctExtensionFromCoupons, GetTAcctNumber(TACCTID), "")
+                strAcctNum = AcctNum & IIf(Not CurBank.RemoveTAcctExtensionFromCoupons, GetTAcctNumber(TACCTID, bRunAcctNumbers), "")
             Else
-                strAcctNum = AcctNum & IIf(Not CurBank.RemoveTAcctExtensionFromCoupons, "-" & GetTAcctNumber(TACCTID), "")
+                strAcctNum = AcctNum & IIf(Not CurBank.RemoveTAcctExtensionFromCoupons, "-" & GetTAcctNumber(TACCTID, bRunAcctNumbers), "")
             End If
 
             Return strAcctNum
@@ -41,7 +41,7 @@ Partial Public Class Statements
         End Using
     End Function
 
-    Public Function GetLateDate(ByVal DueDate As Date, ByVal DaysLateForFeeCharge As Integer) As Date
+    Public Shared Function GetLateDate(ByVal DueDate As Date, ByVal DaysLateForFeeCharge As Integer) As Date
 
         Using timer = LoggingService.MethodTimeLogger.StartTimedMethod("AR.Statements.Generation")
             Dim dLateDate As Date

@@ -697,37 +697,37 @@ Partial Public Class Statements
 					table.TotalWidth = CType(lmargin, Single)
 					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Date", fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
 					cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.LEFT_BORDER Or iTextSharp.text.Rectangle.TOP_BORDER
-					cell.BackgroundColor = iTextSharp.text.BaseColor.LIGHT_GRAY
+					cell.BackgroundColor = iTextSharp.text.BaseColor.LightGray
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 					table.AddCell(cell)
 
 					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Description", fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
 					cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.TOP_BORDER
-					cell.BackgroundColor = iTextSharp.text.BaseColor.LIGHT_GRAY
+					cell.BackgroundColor = iTextSharp.text.BaseColor.LightGray
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 					table.AddCell(cell)
 
 					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Ref#", fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
 					cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.TOP_BORDER
-					cell.BackgroundColor = iTextSharp.text.BaseColor.LIGHT_GRAY
+					cell.BackgroundColor = iTextSharp.text.BaseColor.LightGray
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 					table.AddCell(cell)
 
 					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Charges", fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
 					cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.TOP_BORDER
-					cell.BackgroundColor = iTextSharp.text.BaseColor.LIGHT_GRAY
+					cell.BackgroundColor = iTextSharp.text.BaseColor.LightGray
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 					table.AddCell(cell)
 
 					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Payment", fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
 					cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.TOP_BORDER
-					cell.BackgroundColor = iTextSharp.text.BaseColor.LIGHT_GRAY
+					cell.BackgroundColor = iTextSharp.text.BaseColor.LightGray
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 					table.AddCell(cell)
 
 					cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Balance", fontHeaderText)), iTextSharp.text.pdf.PdfPCell)
 					cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.TOP_BORDER Or iTextSharp.text.Rectangle.RIGHT_BORDER
-					cell.BackgroundColor = iTextSharp.text.BaseColor.LIGHT_GRAY
+					cell.BackgroundColor = iTextSharp.text.BaseColor.LightGray
 					cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 					table.AddCell(cell)
 
@@ -953,37 +953,37 @@ Partial Public Class Statements
 
 							cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Date", fontHeaderTextBold)), iTextSharp.text.pdf.PdfPCell)
 							cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.LEFT_BORDER Or iTextSharp.text.Rectangle.TOP_BORDER
-							cell.BackgroundColor = iTextSharp.text.BaseColor.LIGHT_GRAY
+							cell.BackgroundColor = iTextSharp.text.BaseColor.LightGray
 							cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 							table.AddCell(cell)
 
 							cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Description", fontHeaderTextBold)), iTextSharp.text.pdf.PdfPCell)
 							cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.TOP_BORDER
-							cell.BackgroundColor = iTextSharp.text.BaseColor.LIGHT_GRAY
+							cell.BackgroundColor = iTextSharp.text.BaseColor.LightGray
 							cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 							table.AddCell(cell)
 
 							cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Ref#", fontHeaderTextBold)), iTextSharp.text.pdf.PdfPCell)
 							cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.TOP_BORDER
-							cell.BackgroundColor = iTextSharp.text.BaseColor.LIGHT_GRAY
+							cell.BackgroundColor = iTextSharp.text.BaseColor.LightGray
 							cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 							table.AddCell(cell)
 
 							cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Charges", fontHeaderTextBold)), iTextSharp.text.pdf.PdfPCell)
 							cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.TOP_BORDER
-							cell.BackgroundColor = iTextSharp.text.BaseColor.LIGHT_GRAY
+							cell.BackgroundColor = iTextSharp.text.BaseColor.LightGray
 							cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 							table.AddCell(cell)
 
 							cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Payment", fontHeaderTextBold)), iTextSharp.text.pdf.PdfPCell)
 							cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.TOP_BORDER
-							cell.BackgroundColor = iTextSharp.text.BaseColor.LIGHT_GRAY
+							cell.BackgroundColor = iTextSharp.text.BaseColor.LightGray
 							cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 							table.AddCell(cell)
 
 							cell = CType(New iTextSharp.text.pdf.PdfPCell(New iTextSharp.text.Phrase("Balance", fontHeaderTextBold)), iTextSharp.text.pdf.PdfPCell)
 							cell.Border = iTextSharp.text.Rectangle.BOTTOM_BORDER Or iTextSharp.text.Rectangle.TOP_BORDER Or iTextSharp.text.Rectangle.RIGHT_BORDER
-							cell.BackgroundColor = iTextSharp.text.BaseColor.LIGHT_GRAY
+							cell.BackgroundColor = iTextSharp.text.BaseColor.LightGray
 							cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_CENTER
 							table.AddCell(cell)
 

@@ -654,34 +654,34 @@ Partial Public Class Statements
 
                     Dim pdfCell2 As PdfPCell = New PdfPCell(New Phrase("Date", SubT2Font))
                     pdfCell2.Border = PdfPCell.BOTTOM_BORDER + PdfPCell.TOP_BORDER + PdfPCell.LEFT_BORDER
-                    pdfCell2.BackgroundColor = BaseColor.LIGHT_GRAY
+                    pdfCell2.BackgroundColor = BaseColor.LightGray
                     pdfCell2.HorizontalAlignment = PdfPCell.ALIGN_LEFT
                     SuTable2.AddCell(pdfCell2)
                     pdfCell2 = New PdfPCell(New Phrase("Invoice #", SubT2Font))
                     pdfCell2.Border = PdfPCell.TOP_BORDER + PdfPCell.BOTTOM_BORDER
-                    pdfCell2.BackgroundColor = BaseColor.LIGHT_GRAY
+                    pdfCell2.BackgroundColor = BaseColor.LightGray
                     pdfCell2.HorizontalAlignment = PdfPCell.ALIGN_LEFT
                     SuTable2.AddCell(pdfCell2)
                     pdfCell2 = New PdfPCell(New Phrase("Description", SubT2Font))
                     pdfCell2.Border = PdfPCell.TOP_BORDER + PdfPCell.BOTTOM_BORDER
-                    pdfCell2.BackgroundColor = BaseColor.LIGHT_GRAY
+                    pdfCell2.BackgroundColor = BaseColor.LightGray
                     pdfCell2.HorizontalAlignment = PdfPCell.ALIGN_CENTER
                     SuTable2.AddCell(pdfCell2)
                     pdfCell2 = New PdfPCell(New Phrase("Ref#", SubT2Font))
                     pdfCell2.Border = PdfPCell.TOP_BORDER + PdfPCell.BOTTOM_BORDER
-                    pdfCell2.BackgroundColor = BaseColor.LIGHT_GRAY
+                    pdfCell2.BackgroundColor = BaseColor.LightGray
                     pdfCell2.HorizontalAlignment = PdfPCell.ALIGN_CENTER
                     SuTable2.AddCell(pdfCell2)
 
                     pdfCell2 = New PdfPCell(New Phrase("Amount", SubT2Font))
                     pdfCell2.Border = PdfPCell.TOP_BORDER + PdfPCell.BOTTOM_BORDER
-                    pdfCell2.BackgroundColor = BaseColor.LIGHT_GRAY
+                    pdfCell2.BackgroundColor = BaseColor.LightGray
                     pdfCell2.HorizontalAlignment = PdfPCell.ALIGN_CENTER
                     SuTable2.AddCell(pdfCell2)
 
                     pdfCell2 = New PdfPCell(New Phrase("Open Amount", SubT2Font))
                     pdfCell2.Border = PdfPCell.RIGHT_BORDER + PdfPCell.TOP_BORDER + PdfPCell.BOTTOM_BORDER
-                    pdfCell2.BackgroundColor = BaseColor.LIGHT_GRAY
+                    pdfCell2.BackgroundColor = BaseColor.LightGray
                     pdfCell2.HorizontalAlignment = PdfPCell.ALIGN_CENTER
                     SuTable2.AddCell(pdfCell2)
                     SuTable2.HeaderRows = 1
@@ -912,36 +912,36 @@ Partial Public Class Statements
                             ' chunk, and SubRow counts them.
                             pdfCell2 = New PdfPCell(New Phrase("Date", SubT2Font))
                             pdfCell2.Border = PdfPCell.BOTTOM_BORDER + PdfPCell.TOP_BORDER + PdfPCell.LEFT_BORDER
-                            pdfCell2.BackgroundColor = BaseColor.LIGHT_GRAY
+                            pdfCell2.BackgroundColor = BaseColor.LightGray
                             pdfCell2.HorizontalAlignment = PdfPCell.ALIGN_LEFT
                             SuTable2.AddCell(pdfCell2)
                             pdfCell2 = New PdfPCell(New Phrase("Invoice #", SubT2Font))
                             pdfCell2.Border = PdfPCell.TOP_BORDER + PdfPCell.BOTTOM_BORDER
-                            pdfCell2.BackgroundColor = BaseColor.LIGHT_GRAY
+                            pdfCell2.BackgroundColor = BaseColor.LightGray
                             pdfCell2.HorizontalAlignment = PdfPCell.ALIGN_LEFT
                             SuTable2.AddCell(pdfCell2)
                             pdfCell2 = New PdfPCell(New Phrase("Description", SubT2Font))
                             pdfCell2.Border = PdfPCell.TOP_BORDER + PdfPCell.BOTTOM_BORDER
-                            pdfCell2.BackgroundColor = BaseColor.LIGHT_GRAY
+                            pdfCell2.BackgroundColor = BaseColor.LightGray
                             pdfCell2.HorizontalAlignment = PdfPCell.ALIGN_CENTER
                             SuTable2.AddCell(pdfCell2)
 
 
                             pdfCell2 = New PdfPCell(New Phrase("Ref#", SubT2Font))
                             pdfCell2.Border = PdfPCell.TOP_BORDER + PdfPCell.BOTTOM_BORDER
-                            pdfCell2.BackgroundColor = BaseColor.LIGHT_GRAY
+                            pdfCell2.BackgroundColor = BaseColor.LightGray
                             pdfCell2.HorizontalAlignment = PdfPCell.ALIGN_CENTER
                             SuTable2.AddCell(pdfCell2)
 
                             pdfCell2 = New PdfPCell(New Phrase("Amount", SubT2Font))
                             pdfCell2.Border = PdfPCell.TOP_BORDER + PdfPCell.BOTTOM_BORDER
-                            pdfCell2.BackgroundColor = BaseColor.LIGHT_GRAY
+                            pdfCell2.BackgroundColor = BaseColor.LightGray
                             pdfCell2.HorizontalAlignment = PdfPCell.ALIGN_CENTER
                             SuTable2.AddCell(pdfCell2)
 
                             pdfCell2 = New PdfPCell(New Phrase("Open Amount", SubT2Font))
                             pdfCell2.Border = PdfPCell.RIGHT_BORDER + PdfPCell.TOP_BORDER + PdfPCell.BOTTOM_BORDER
-                            pdfCell2.BackgroundColor = BaseColor.LIGHT_GRAY
+                            pdfCell2.BackgroundColor = BaseColor.LightGray
                             pdfCell2.HorizontalAlignment = PdfPCell.ALIGN_CENTER
                             SuTable2.AddCell(pdfCell2)
                             SubRow += 1

@@ -48,8 +48,8 @@ Partial Public Class Statements
                 ' Error correction level Q lets a scanner recover the code with roughly a
                 ' quarter of it damaged or covered.
                 Dim QRCodeData As QRCoder.QRCodeData = New QRCoder.QRCodeGenerator().CreateQrCode(qrAccount.QrUrl, QRCoder.QRCodeGenerator.ECCLevel.Q)
-                Dim qrCodeimage As iTextSharp.text.Image = iTextSharp.text.Image.GetInstance(New QRCoder.QRCode(QRCodeData).GetGraphic(2), System.Drawing.Imaging.ImageFormat.Bmp)
-                Dim PAYCTAimage As iTextSharp.text.Image = iTextSharp.text.Image.GetInstance(My.Resources.PAYCTA_Click, System.Drawing.Imaging.ImageFormat.Bmp)
+                Dim qrCodeimage As iTextSharp.text.Image = iTextSharp.text.Image.GetInstance(ImageBytes(New QRCoder.QRCode(QRCodeData).GetGraphic(2), System.Drawing.Imaging.ImageFormat.Bmp))
+                Dim PAYCTAimage As iTextSharp.text.Image = iTextSharp.text.Image.GetInstance(ImageBytes(My.Resources.PAYCTA_Click, System.Drawing.Imaging.ImageFormat.Bmp))
                 ' The 85 here must match the fixed 85 x 85 link rectangle in
                 ' AddImageWithHyperlink, or the clickable area will not line up with the
                 ' printed code.
@@ -205,4 +205,11 @@ Partial Public Class Statements
 
 #End Region
 
+    ' The PDF library takes an image as encoded bytes, so the picture is written out in the given format first.
+    Private Shared Function ImageBytes(ByVal img As System.Drawing.Image, ByVal format As System.Drawing.Imaging.ImageFormat) As Byte()
+        Using ms As New IO.MemoryStream()
+            img.Save(ms, format)
+            Return ms.ToArray()
+        End Using
+    End Function
 End Class

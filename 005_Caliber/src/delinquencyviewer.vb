@@ -144,7 +144,7 @@ Partial Public Class frmDelinquency
 
                         Dim sFile As String = ""
 
-                        sFile = (New Delinquency.Statements).GetNextFileName(False)
+                        sFile = (New Statements).GetNextFileName(False)
 
                         ' FileMode.Create replaces any existing file of that name.
                         Dim f As New IO.FileStream(sFile, IO.FileMode.Create, IO.FileAccess.Write)

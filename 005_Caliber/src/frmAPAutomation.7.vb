@@ -389,4 +389,26 @@ Partial Public Class frmAPAutomation
     End Function
 
 
+    ''' <summary>
+    ''' Runs the form's first load once, on the refresh timer's first tick after Load: it stops the
+    ''' timer and opens the batches group of each enabled provider. The initial-load flags tell the
+    ''' group-changed handlers that this switch is the first load, which they skip.
+    ''' </summary>
+    Private NotInheritable Class LoadTimerContext
+        Public Owner As frmAPAutomation
+        Public RefreshTimer As System.Windows.Forms.Timer
+
+        Public Sub RefreshTimer_Tick(sender As Object, e As EventArgs)
+            RefreshTimer.Stop()
+            If Owner._enableVeltalix Then
+                Owner._isInitialLoadVeltalix = True
+                Owner.SelectVeltalixBatchesGroup(True)
+            End If
+            If Owner._enableAvid Then
+                Owner._isInitialLoadAvid = True
+                Owner.SelectAvidBatchesGroup(True)
+            End If
+        End Sub
+    End Class
+
 End Class

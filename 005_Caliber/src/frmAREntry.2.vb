@@ -13,7 +13,7 @@ Partial Public Class frmAREntry
     Private WithEvents Label1 As System.Windows.Forms.Label
     Private WithEvents dtpPostingDate As ControlsLib.BMDatePicker
     Private WithEvents Label2 As System.Windows.Forms.Label
-    Private WithEvents cboPostingCodes As DevExpress.XtraEditors.ComboBox
+    Private WithEvents cboPostingCodes As DevExpress.XtraEditors.ComboBoxEdit
     Private WithEvents Label3 As System.Windows.Forms.Label
     Private WithEvents txtAmount As DevExpress.XtraEditors.TextEdit
     Private WithEvents txtRefNumber As DevExpress.XtraEditors.TextEdit
@@ -24,7 +24,7 @@ Partial Public Class frmAREntry
     Private WithEvents btnCancel As ControlsLib.DJButton
     Private WithEvents btnSaveExit As ControlsLib.DJButton
     Private WithEvents btnSaveNew As ControlsLib.DJButton
-    Private WithEvents cboPaymentType As DevExpress.XtraEditors.ComboBox
+    Private WithEvents cboPaymentType As DevExpress.XtraEditors.ComboBoxEdit
     Private WithEvents Label7 As System.Windows.Forms.Label
     Private WithEvents rAuto As System.Windows.Forms.RadioButton
     Private WithEvents rManual As System.Windows.Forms.RadioButton
@@ -40,7 +40,7 @@ Partial Public Class frmAREntry
     Private WithEvents colApply As System.Windows.Forms.DataGridViewTextBoxColumn
     Private WithEvents ImageList1 As System.Windows.Forms.ImageList
     Private WithEvents chkACH As ControlsLib.TGCheckBox
-    Private WithEvents cmbCostCenter As DevExpress.XtraEditors.ComboBox
+    Private WithEvents cmbCostCenter As DevExpress.XtraEditors.ComboBoxEdit
     Private WithEvents Label9 As System.Windows.Forms.Label
     Private WithEvents chkPrintReceipt As ControlsLib.TGCheckBox
     Private WithEvents pd1 As System.Windows.Forms.PrintDialog
@@ -210,8 +210,8 @@ Partial Public Class frmAREntry
     End Function
 
 
-    Private Delegate Function DEL_GetComboBoxSelectedItem(ByVal cbo As DevExpress.XtraEditors.ComboBox) As Object
-    Private Function GetComboBoxSelectedItem_THREADSAFE(ByVal cbo As DevExpress.XtraEditors.ComboBox) As Object
+    Private Delegate Function DEL_GetComboBoxSelectedItem(ByVal cbo As DevExpress.XtraEditors.ComboBoxEdit) As Object
+    Private Function GetComboBoxSelectedItem_THREADSAFE(ByVal cbo As DevExpress.XtraEditors.ComboBoxEdit) As Object
         If cbo.InvokeRequired Then
             Dim d As New DEL_GetComboBoxSelectedItem(AddressOf GetComboBoxSelectedItem_THREADSAFE)
             ' The selected item is returned untyped, so callers must cast it to the list's item

@@ -38,8 +38,8 @@ Partial Public Class frmAREntry
         End If
     End Sub
 
-    Private Delegate Sub DEL_SetComboBoxSelectedIndex(cbo As DevExpress.XtraEditors.ComboBox, iSelectedIndex As Integer)
-    Private Sub SetComboBoxSelectedIndex_THREADSAFE(cbo As DevExpress.XtraEditors.ComboBox, iSelectedIndex As Integer)
+    Private Delegate Sub DEL_SetComboBoxSelectedIndex(cbo As DevExpress.XtraEditors.ComboBoxEdit, iSelectedIndex As Integer)
+    Private Sub SetComboBoxSelectedIndex_THREADSAFE(cbo As DevExpress.XtraEditors.ComboBoxEdit, iSelectedIndex As Integer)
         If cbo.InvokeRequired Then
             Dim d As New DEL_SetComboBoxSelectedIndex(AddressOf SetComboBoxSelectedIndex_THREADSAFE)
             cbo.Invoke(d, New Object() {cbo, iSelectedIndex})

@@ -22,8 +22,8 @@ Partial Public Class frmAREntry
       Dim passPostingDate As Date = dtpPostingDate.Value
       ' In a closed period the user may confirm to post anyway; declining cancels before anything
       ' is built.
-      If Not Globals.CCSettings.AllowPostingToThisPeriod(mCurUnitAccount.ClientID, , passPostingDate) Then
-        If Globals.ClosedPeriodMsgBox(Me, Globals.gUsr) = False Then
+      If Not SharedObjects.Globals.CCSettings.AllowPostingToThisPeriod(mCurUnitAccount.ClientID, Enums.ClosingTypes.AR, passPostingDate) Then
+        If SharedObjects.Globals.ClosedPeriodMsgBox(Me, Globals.gUsr) = False Then
           eMsg = "Transaction Cancelled"
           Return False
         End If
@@ -36,7 +36,7 @@ Partial Public Class frmAREntry
         .ARBasis = mCurUnitAccount.ARBasis
         ' Payments are stored as negative amounts and charges as positive, so an entered payment
         ' of 100.00 becomes -100.00.
-        .Amount = IIf(DirectCast(cboPostingCodes.SelectedItem, PostingCode).Type = CaliberData.Enums.PostingCodeTypes.Payment, -xNullFunctions.decNull(txtAmount.Text), xNullFunctions.decNull(txtAmount.Text))
+        .Amount = IIf(DirectCast(cboPostingCodes.SelectedItem, PostingCode).Type = AlmeVo.Enums.PostingCodeTypes.Payment, -xNullFunctions.decNull(txtAmount.Text), xNullFunctions.decNull(txtAmount.Text))
         .BatchID = 0
         .ClientID = mCurUnitAccount.ClientID
         .PostingCode = CType(cboPostingCodes.SelectedItem, PostingCode)
@@ -58,7 +58,7 @@ Partial Public Class frmAREntry
         ' description, to the posting code itself.
         .Description = IIf(txtDescription.Text <> "", txtDescription.Text, IIf(DirectCast(cboPostingCodes.SelectedItem, PostingCode).LineItemDescription <> "", DirectCast(cboPostingCodes.SelectedItem, PostingCode).LineItemDescription, mCurTrans.PostingCode))
         If cboPaymentType.SelectedItem IsNot Nothing Then
-          .PaymentType = CType(CType(cboPaymentType.SelectedItem, ListItem).Value, CaliberData.Enums.PaymentTypes)
+          .PaymentType = CType(CType(cboPaymentType.SelectedItem, ListItem).Value, AlmeVo.Enums.PaymentTypes)
         End If
 
         .PostingDate = dtpPostingDate.Value.ToShortDateString
@@ -76,7 +76,7 @@ Partial Public Class frmAREntry
         End If
         mARAmounts.Add(mCurTrans.Amount)
 
-        If .PostingCode.Type = CaliberData.Enums.PostingCodeTypes.Payment Then
+        If .PostingCode.Type = AlmeVo.Enums.PostingCodeTypes.Payment Then
           For r As Integer = 0 To dgMain.Rows.Count - 1
             ' Only grid rows with a nonzero amount in column 5 get an applied payment, and that
             ' cell supplies the amount.
@@ -111,7 +111,7 @@ Partial Public Class frmAREntry
       ' The process amount is the entered text, unsigned, while the transaction carries the signed
       ' amount.
       Dim pc As New Common_Objects.TransactionProcess(mCurTrans.CostCenterID) With {.Amount = txtAmount.Text, _
-                                  .ARTransactions = {mCurTrans}, _
+                                  .ARTransactions = New ArrayList From {mCurTrans}, _
                                   .Description = mCurTrans.Description, _
                                   .PostingCode = CType(cboPostingCodes.SelectedItem, PostingCode), _
                                   .PostingDate = dtpPostingDate.Value.ToShortDateString, _

@@ -9,7 +9,6 @@ Imports Common_Objects.CalendarClickedEventArgs
 Imports Common_Objects.FunctionsAR
 Imports Common_Objects.Formatting
 Imports Common_Objects.Notes
-Imports Common_Objects.Functions
 Imports Common_Objects.Feedback
 Imports AP_Objects
 Imports Common_Objects.FunctionsSQL

@@ -4,27 +4,6 @@ Imports AlmeVo
 Partial Public Class frmAREntry
   Inherits DevExpress.XtraEditors.XtraForm
 
-  Private Delegate Sub DEL_AddDGRow(ByVal dg As DataGridView, ByVal dgvr As DataGridViewRow)
-  Private Delegate Sub DEL_ClearDGRows(ByVal dg As DataGridView)
-  Private Delegate Sub DEL_ClickButton(ByVal btn As ControlsLib.DJButton)
-  Private Delegate Sub DEL_CreateDGRow(ByVal dg As DataGridView, ByRef dgvr As DataGridViewRow, ByVal obj() As Object)
-  Private Delegate Function DEL_GetComboBoxSelectedItem(ByVal cbo As DevExpress.XtraEditors.ComboBox) As Object
-  Private Delegate Function DEL_GetDGRowCount(ByVal dg As DataGridView) As Integer
-  Private Delegate Function DEL_GetTextBoxText(ByVal txt As ControlsLib.DJTextBox) As String
-  Private Delegate Function DEL_GetTextEditText(ByVal txt As DevExpress.XtraEditors.TextEdit) As String
-  Private Delegate Sub DEL_SetCheckBoxCheck(ByVal chk As ControlsLib.TGCheckBox, ByVal bChecked As Boolean)
-  Private Delegate Sub DEL_SetComboBoxSelectedIndex(ByVal cbo As DevExpress.XtraEditors.ComboBox, ByVal iSelectedIndex As Integer)
-  Private Delegate Sub DEL_SetControlEnabled(ByVal ctl As Control, ByVal Enabled As Boolean)
-  Private Delegate Sub DEL_SetCostCenter(ByVal iCostCenterID As Integer)
-  Private Delegate Sub DEL_SetDGRowBackColor(ByVal dg As DataGridView, ByRef dgvr As DataGridViewRow, ByVal bcol As Color)
-  Private Delegate Sub DEL_SetLabelText(ByVal lbl As Label, ByVal sText As String)
-  Private Delegate Sub DEL_SetMLTextBoxText(ByVal txt As ControlsLib.BMMultiLineTextBox, ByVal sText As String)
-  Private Delegate Sub DEL_SetPostingCode(ByVal iPostingCodeID As Integer)
-  Private Delegate Sub DEL_SetPostingCodeIndex(ByVal index As Integer)
-  Private Delegate Sub DEL_SetPostingDate(ByVal dPostingDate As Date)
-  Private Delegate Sub DEL_SetRadioButtonCheck(ByVal rdo As RadioButton, ByVal bChecked As Boolean)
-  Private Delegate Sub DEL_SetTextBoxText(ByVal txt As DevExpress.XtraEditors.TextEdit, ByVal sText As String)
-
   Private Sub dgMain_CellEndEdit(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgMain.CellEndEdit
     ' The edited cell is reformatted as currency before the total is rebuilt from every row.
     dgMain.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = FormatCurrency(xNullFunctions.decNull(dgMain.Rows(e.RowIndex).Cells(e.ColumnIndex).Value))

@@ -646,7 +646,7 @@ Public Class frmAccountNotes
         wsheet = Nothing
         excel.WindowState = Microsoft.Office.Interop.Excel.XlWindowState.xlNormal
         excel.Visible = True
-        Functions.releaseObject(excel)
+        Common_Objects.Globals.releaseObject(excel)
         excel = Nothing
         GCwrap.Collect()
         GCwrap.WaitForPendingFinalizers()

@@ -46,7 +46,7 @@ Partial Public Class frmArchitectural
                 If stage.ApprovalStage = True Then mNewStage = stage
             Next
 
-            Dim ArcProcessor As New BelteLin.ArchitecturalProcessing(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType)
+            Dim ArcProcessor As New ArchitecturalProcessing(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType)
             Dim ss As String = ""
 
             If mNewStage IsNot Nothing Then
@@ -91,7 +91,7 @@ Partial Public Class frmArchitectural
                 If stage.RejectionStage = True Then mNewStage = stage
             Next
 
-            Dim ArcProcessor As New BelteLin.ArchitecturalProcessing(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType)
+            Dim ArcProcessor As New ArchitecturalProcessing(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType)
             Dim ss As String = ""
 
             If mNewStage IsNot Nothing Then
@@ -167,7 +167,7 @@ Partial Public Class frmArchitectural
                         If mItem.ID = fl.SelectedID Then mNewStage = CType(mItem.Tag, ArcClasses.ArchitecturalStage)
                     Next
 
-                    Dim ArcProcessor As New BelteLin.ArchitecturalProcessing(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType)
+                    Dim ArcProcessor As New ArchitecturalProcessing(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType)
                     Dim ss As String = ""
 
                     ' A failure with an empty message still falls through to the reload below.
@@ -231,7 +231,7 @@ Partial Public Class frmArchitectural
                 ' The same date is passed for both date arguments, so both are today.
                 Dim mEffectiveDate As Date = Date.Today
 
-                Dim ArcProcessor As New BelteLin.ArchitecturalProcessing(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType)
+                Dim ArcProcessor As New ArchitecturalProcessing(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType)
 
                 If ArcProcessor.ProcessSteps(mStepList, mArcItem, mEffectiveDate, mEffectiveDate, mCurStage, mBatch1, ss) = False Then
                     MsgBox(ss, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
@@ -272,7 +272,7 @@ Partial Public Class frmArchitectural
                 If e.RowHandle > -1 Then
                     Dim g As GridFriendlyArcStep = CType(gvSteps.GetRow(e.RowHandle), GridFriendlyArcStep)
                     If g Is Nothing Then Exit Sub
-                    Dim arcstep As ArcClasses.ArchitecturalStep = g.ArcStep
+                    Dim arcstep As ArcClasses.ArcStep = g.ArcStep
                     If arcstep Is Nothing Then Exit Sub
                 End If
 

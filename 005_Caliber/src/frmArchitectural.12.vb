@@ -211,7 +211,7 @@ Partial Public Class frmArchitectural
 		LoggingService.MethodTimeLogger.Enter(Reflection.MethodBase.GetCurrentMethod(), "Toolboxes.Architectural Viewer.Architectural Request", New Object() {sender, e}, False)
 		Dim lTimer As Stopwatch = Stopwatch.StartNew()
 		Try
-			Dim Hit = CType(sender, DevExpress.XtraGrid.Views.Grid.GridView).CalcHitInfo(New Drawing.Point(e.X, e.Y))
+			Dim Hit = CType(sender, DevExpress.XtraGrid.Views.Grid.GridView).CalcHitInfo(New System.Drawing.Point(e.X, e.Y))
 			' Only a click in the first 30 pixels of the row indicator toggles the selection.
 			' Clicks anywhere else in the grid do nothing here.
 			If Hit.HitTest = DevExpress.XtraGrid.Views.Grid.ViewInfo.GridHitTest.RowIndicator And e.X < 30 Then

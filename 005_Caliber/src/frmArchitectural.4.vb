@@ -97,7 +97,7 @@ Partial Public Class frmArchitectural
             ' Without "Manage Architectural Items" the whole form is made read-only, and the
             ' action buttons are then disabled one by one.
             If bReadOnly Then
-                Functions.RecurseReadonlyControls(Me, btnCancel)
+                Functions.RecurseReadonlyControlsDX(Me, btnCancel)
                 btnApprove.Enabled = False
                 btnReject.Enabled = False
                 btnAdvanceStage.Enabled = False

@@ -27,8 +27,6 @@ Imports DataCore.Core
 Partial Public Class frmArchitectural
     Inherits DevExpress.XtraEditors.XtraForm
 
-    Public Property Client As Common_Objects.Client
-
     Private Sub LoadSteps()
         Using Timer As New LoggingService.PerfTimer(enums.ModuleTitles.Architectural, enums.ModuleNames.ArchitecturalRequest)
 
@@ -200,6 +198,44 @@ Partial Public Class frmArchitectural
         End Using
     End Sub
 
+
+    ''' <summary>
+    ''' Resends the archived letters of this template for the item without asking (no new letter is
+    ''' made). False with erMsg set when none was sent before.
+    ''' </summary>
+    Private Function ReconstituePreviouslyPrinted(TemplateID As Integer, RefID As Integer, RefType As Integer, ByRef erMsg As String) As Boolean
+        Dim bReprinted As Boolean = False
+        If Not PreviouslyPrinted(TemplateID, RefID, RefType, bReprinted, False) OrElse Not bReprinted Then
+            erMsg = "No previously printed letter was found for this architectural item and template."
+            Return False
+        End If
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Sends the letter of action aa for item ArchitecturalID through ArchitecturalProcessing (view/edit,
+    ''' archive, email or print per recipient); labels gets an address label for each contact whose
+    ''' letter was printed. stp Nothing uses an empty step; batchID 0 draws a fresh batch number.
+    ''' </summary>
+    Private Function PrintArchitectural(aa As ArcClasses.ArchitecturalAction, ArchitecturalID As Integer, ByRef labels As ArrayList, ByRef erMsg As String,
+                                        src As Violation.ViolationSources, batchID As Integer, stp As ArcClasses.ArcStep, ByRef pDocID As Integer) As Boolean
+        Dim arcProcessor As New ArchitecturalProcessing(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType)
+        Dim printedContactIDs As New List(Of Integer)
+        If Not arcProcessor.PrintLetter(aa, stp, ArchitecturalID, batchID, erMsg, src, pDocID, printedContactIDs) Then Return False
+        If labels Is Nothing Then labels = New ArrayList
+        For Each contactID As Integer In printedContactIDs.Distinct()
+            Dim ds As New DataSet
+            Dim prms() As OleDb.OleDbParameter = {
+                AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, contactID, "@ContactID", ParameterDirection.Input, 0),
+                AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 0, "@Option", ParameterDirection.Input, 0)}
+            If Globals.DT.ExecuteSPFill("GetAddressLabelInfoForContactID", prms, "ALI", ds, erMsg) Then
+                For Each row As DataRow In ds.Tables("ALI").Rows
+                    labels.Add(New AddLabelInfo(row, False))
+                Next
+            End If
+        Next
+        Return True
+    End Function
 
     Private Function PrintThisArchitectural(aa As ArcClasses.ArchitecturalAction, PrintLabels As Boolean, ByRef bEmail As Boolean, ByRef bReprinted As Boolean,
                                             ReconstitueOnly As Boolean, ByRef pDocID As Integer, ByRef erMsg As String) As Boolean

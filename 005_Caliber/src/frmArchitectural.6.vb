@@ -15,7 +15,7 @@ Partial Public Class frmArchitectural
     ''' current request and sends any requested e-mails.
     ''' </summary>
     Private Sub NewNote()
-        Dim NewR As DataGridViewRow
+        Dim NewR As ControlsLib.DJDataGridViewRow
 
         Dim n As CommonClasses.Note
         Dim NoteDlg As Notes.frmNote
@@ -41,7 +41,7 @@ Partial Public Class frmArchitectural
                     n.RefID = mArcItem.ID
                     n.RefType = ObjectTypes.ArcRequest
                     n.Type = NoteTypes.Architectural
-                    n.Save(, mArcItem.ClientID)
+                    n.Save("", mArcItem.ClientID)
 
                     'EMAIL NOTIFICATION FOR ARCHITECTURAL NOTE
                     CreateNoteEmailNotification(n)
@@ -82,7 +82,7 @@ Partial Public Class frmArchitectural
 
                         n = NoteDlg.Note
 
-                        n.Save(, mArcItem.ClientID)
+                        n.Save("", mArcItem.ClientID)
 
                         'EMAIL NOTIFICATION FOR ARCHITECTURAL NOTE EDITED
                         CreateNoteEmailNotification(n)
@@ -396,7 +396,7 @@ Partial Public Class frmArchitectural
                     ' The state is marked Deleted before Delete. The grid row is removed only if
                     ' Delete returns without throwing.
                     n.State = ObjectStates.Deleted
-                    n.Delete()
+                    n.Delete("")
                     dgNotes.RemoveRow(R)
                     Me.dgNotes.ClearSelection()
                 End If

@@ -6,12 +6,6 @@ Imports AlmeVo
 Partial Public Class frmArchitectural
     Inherits DevExpress.XtraEditors.XtraForm
 
-    ''' <summary>
-    ''' Each flag guards one tab's loader: while it stays False, every visit to that tab calls the
-    ''' loader again.
-    ''' </summary>
-    Private bActionsLoaded As Boolean, bNotesLoaded As Boolean, _
-        bDocsLoaded As Boolean, bLettersLoaded As Boolean, bStepsLoaded As Boolean, bFeesLoaded As Boolean
     Private Sub btnSave_Click(sender As System.Object, e As System.EventArgs) Handles btnSave.Click
         ' Every handler follows the same pattern. Enter is logged, a stopwatch runs, and any
         ' exception is logged as a Fault and rethrown. The elapsed time is logged in Finally, so

@@ -83,7 +83,7 @@ Partial Public Class frmArchitectural
                 dr = ds.Tables("PD").Rows(0)
                 myDocs.Add(xNullFunctions.iNull(dr("PDocID"), 0, True))
             Else
-                Dim fSel As New frmSelectDocument(ds)
+                Dim fSel As New Common_Objects.frmSelectDocument(ds)
                 ' Cancelling still returns True so the caller does not treat the letter as never
                 ' printed.
                 If fSel.ShowDialog() = Windows.Forms.DialogResult.Cancel Then

@@ -80,7 +80,7 @@ Public Class frmAssetEntry
         ' all treat -1 as "not a real type".
         Dim newpt As New PrimaryAssetType
         newpt.AssetTypeName = "<New Type>"
-        newpt.bbe = mPrimaryType
+        newpt.AssetPrimaryType = mPrimaryType
         newpt.ID = -1
         cboAssetType.Items.Add(newpt)
     End Sub
@@ -410,7 +410,7 @@ Public Class frmAssetEntry
         mCurAsset.AssetName = txtAssetName.Text
         mCurAsset.AssetTypeDisplayName = CType(cboAssetType.SelectedItem, PrimaryAssetType).ToString
         mCurAsset.AssetType = CInt(AlmeVo.xNullFunctions.iNull(CType(cboAssetType.SelectedItem, PrimaryAssetType).ID, 0, True))
-        mCurAsset.PrimaryAssetType = CType(CInt(AlmeVo.xNullFunctions.iNull(CType(cboAssetType.SelectedItem, PrimaryAssetType).bbe, 0, True)), AlmeVo.Enums.AssetPrimaryTypes)
+        mCurAsset.PrimaryAssetType = CType(CInt(AlmeVo.xNullFunctions.iNull(CType(cboAssetType.SelectedItem, PrimaryAssetType).AssetPrimaryType, 0, True)), AlmeVo.Enums.AssetPrimaryTypes)
         mCurAsset.ClientID = mClientID
         ' Only the fields shown for the selected type are written. Other Asset properties keep the
         ' values they already had.

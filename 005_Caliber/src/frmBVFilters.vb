@@ -150,7 +150,7 @@ Public Class frmBVFilters
                 dEnd = DateAdd(DateInterval.Second, -1, DateAdd(DateInterval.Year, 1, dStart))
             Case 4
                 ' last month
-                dStart = DateAdd(DateInterval.Month, -1, CStr(Today.Month) & "/1/" & CStr(Today.Year))
+                dStart = DateAdd(DateInterval.Month, -1, CDate(CStr(Today.Month) & "/1/" & CStr(Today.Year)))
                 dEnd = DateAdd(DateInterval.Second, -1, DateAdd(DateInterval.Month, 1, dStart))
             Case 5
                 ' last quarter
@@ -164,7 +164,7 @@ Public Class frmBVFilters
                 dEnd = DateAdd(DateInterval.Second, -1, DateAdd(DateInterval.Month, 3, dStart))
             Case 6
                 ' last year
-                dStart = DateAdd(DateInterval.Year, -1, "1/1/" & CStr(Today.Year))
+                dStart = DateAdd(DateInterval.Year, -1, CDate("1/1/" & CStr(Today.Year)))
                 dEnd = DateAdd(DateInterval.Second, -1, DateAdd(DateInterval.Year, 1, dStart))
             Case 8
                 dEnd = (Today.ToShortDateString & " 11:59:59 PM")

@@ -21,6 +21,20 @@ Public Class frmBVHierarchy
     ''' </summary>
     Public Event BatchSelected(b As Batch)
     Public Event SelectionChanged()
+
+    ' SelDateType takes the batch filter's date-range index: 0 no date limit, 7 the range from
+    ' SelStart to SelEnd. SelType takes a batch type ID, 0 for every type.
+    Public Enum DateType
+        ProcessedDate = 0
+    End Enum
+
+    Public Enum DateCriteria
+        date_range = 7
+    End Enum
+
+    Public Enum SelectionType
+        Management = 0
+    End Enum
     Private mbLoadTheBatches As Boolean = False
 #Region "Properties"
     ''' <summary>

@@ -164,9 +164,9 @@ Partial Public Class frmBankManagement
                         l6pre.TraceNumberFieldLeft = mCurBank.CheckRoutingNumber.Substring(0, 8)
                         ' These are the NACHA pre-note codes: 28 is a checking debit and 38 a
                         ' savings debit. Any other account type leaves the code unset.
-                        If xNullFunctions.iNull(y("AccountType"), 0, True) = BalanceAccount.BankAccountTypes.CheckingAccount Then
+                        If xNullFunctions.iNull(y("AccountType"), 0, True) = Enums.ACHAccountTypes.Checking Then
                             l6pre.TransactionCodeField = "28"
-                        ElseIf xNullFunctions.iNull(y("AccountType"), 0, True) = BalanceAccount.BankAccountTypes.SavingsAccount Then
+                        ElseIf xNullFunctions.iNull(y("AccountType"), 0, True) = Enums.ACHAccountTypes.Savings Then
                             l6pre.TransactionCodeField = "38"
                         End If
                         lCurIndividual += 1
@@ -317,9 +317,9 @@ Partial Public Class frmBankManagement
                         l6pre.IndividualIDField = xNullFunctions.sNull(y("UnitAccountNumber"), 0, True)
                         l6pre.SequenceNumber = lCurIndividual
                         l6pre.TraceNumberFieldLeft = mCurBank.CheckRoutingNumber.Substring(0, 8)
-                        If xNullFunctions.iNull(y("AccountType"), 0, True) = BalanceAccount.BankAccountTypes.CheckingAccount Then
+                        If xNullFunctions.iNull(y("AccountType"), 0, True) = Enums.ACHAccountTypes.Checking Then
                             l6pre.TransactionCodeField = "28"
-                        ElseIf xNullFunctions.iNull(y("AccountType"), 0, True) = BalanceAccount.BankAccountTypes.SavingsAccount Then
+                        ElseIf xNullFunctions.iNull(y("AccountType"), 0, True) = Enums.ACHAccountTypes.Savings Then
                             l6pre.TransactionCodeField = "38"
                         End If
                         lCurIndividual += 1

@@ -226,6 +226,7 @@ Partial Public Class frmBankManagement
     ''' CancelWaitThread can be raised off the UI thread. Close is then sent to the status form's
     ''' own thread through Invoke, which waits until the close has run.
     ''' </summary>
+    Private Delegate Sub DEL_Close()
     Private Sub StatusForm_THREADSAFE()
         If Not fStatus Is Nothing Then
             If fStatus.InvokeRequired Then
@@ -497,7 +498,7 @@ Partial Public Class frmBankManagement
                 Return
             End If
 
-            Dim report = New Reports.DataTableReport(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, SharedObjects.Globals.gUsr.RefID),
+            Dim report = New Reports.DataTableReport(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, SharedObjects.Globals.gUsr),
                                                      accountIdDt,
                                                      "Mutual Pay Account IDs",
                                                      Date.Today.ToShortDateString())

@@ -172,7 +172,7 @@ Public Class frmBankTransfer
             ' The client name and management company settings are read once, because several
             ' integration requests below need them.
             Dim xSourceClientName As String = CommonFunctions.GetClientNameFromClientID(mSourceAccount.ClientID, DT)
-            Dim xMgmtCoSetting As Base.Models.MgmtCoSetting = CommonFunctions.GetMgmtCoSetting(DT)
+            Dim xMgmtCoSetting As Telmevia.Base.Models.MgmtCoSetting = CommonFunctions.GetMgmtCoSetting(DT)
             If chkPostToBank.Checked Then
                 xBankType = CommonFunctions.BankIsAdvancedIntegration(mSourceAccount.AccountID)
 
@@ -200,7 +200,7 @@ Public Class frmBankTransfer
                         '(A) Initialize the API call
                         Dim MOOAPI As MutualPay = New MutualPay(xAccountNumber, xAPIUserName, pwd)
                         balanceReq.BankAccountNumber = mSourceAccount.BankAccountNumber
-                        Dim bankBalanceResponse As Models.BankAccount = MOOAPI.GetBalance(balanceReq)
+                        Dim bankBalanceResponse As LanbeDex.Models.BankAccount = MOOAPI.GetBalance(balanceReq)
                         If bankBalanceResponse.Success = False Then
                             If MsgBox("An error occurred with this bank account (" & mSourceAccount.BankAccountNumber & ") and the transfer at the bank cannot be completed." & IIf(eMsg <> "", " The error was: " & eMsg, "") & vbCrLf & vbCrLf & "Do you want to record the transfer in Caliber anyway?", MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo, "Bank Account Error") = MsgBoxResult.Yes Then
                                 xContinueAfterBankAccountError = True
@@ -711,7 +711,7 @@ Public Class frmBankTransfer
                 ' used only when it is empty.
                 Dim description As String = If(String.IsNullOrEmpty(mSourceAccount.Description) OrElse mSourceAccount.Description = "", txtLongDescription.Text, mSourceAccount.Description)
                 Dim clientName As String = Common_Objects.CommonFunctions.GetClientNameFromClientID(mSourceAccount.ClientID, DT)
-                Dim xMgmtCoSetting As Base.Models.MgmtCoSetting = CommonFunctions.GetMgmtCoSetting(DT)
+                Dim xMgmtCoSetting As Telmevia.Base.Models.MgmtCoSetting = CommonFunctions.GetMgmtCoSetting(DT)
                 'creating the request
                 Dim xReq As New BankingIntegration.Models.TransferRequest
                 xReq.CustomerReferenceId = glTransactionID.ToString

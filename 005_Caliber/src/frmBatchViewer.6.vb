@@ -11,6 +11,7 @@ Imports MCBClasses.Reversals
 Imports Reports
 Imports SharedObjects
 Imports Validation
+Imports frmReason = APVBCheckPrinting.frmReason
 
 Partial Public Class frmBatchViewer
     Inherits DevExpress.XtraEditors.XtraForm

@@ -9,6 +9,7 @@ Imports DevExpress.XtraBars
 Imports DevExpress.XtraLayout.Utils
 Imports Hydra.LoggingService
 Imports Integrations.Banking
+Imports CheckImage = Integrations.Banking.CheckImage
 Imports AlmeVo
 Imports QUAVENO.Models
 Imports System.ComponentModel
@@ -182,7 +183,7 @@ Partial Public Class frmBatchViewer
             For Each tp As TransactionProcess In processesToPost
                 nProc += 1
                 If tp.ARTransactions.Count > 0 Then
-                    AddHandler tp.PostArStatusChanged, AddressOf mFrmProgress.Postar
+                    AddHandler tp.PostArStatusChanged, AddressOf mFrmProgress.SetProgress
                     ' The first process that fails to post stops the loop. Processes posted before
                     ' it stay posted, the batch is reloaded to show that state, and the same-day
                     ' cleanup and count update are skipped.
@@ -385,7 +386,7 @@ Partial Public Class frmBatchViewer
             ' of being rethrown, so the outer catch sees only failures from the message box
             ' itself.
             Try
-                Dim provider As String = Common_Objects.CommonFunctions.GetBankAccountProvider(b.BankID, DT, b.UseCheckaltIntegration)
+                Dim provider = Common_Objects.CommonFunctions.GetBankAccountProvider(b.BankID, DT, b.UseCheckaltIntegration)
                 Dim lockbox As String =
                     Common_Objects.CommonFunctions.GetLockbox(ar.ClientID, b.BankID)
                 Dim bankAccountNumber =
@@ -423,7 +424,7 @@ Partial Public Class frmBatchViewer
                 ' Result blocks this worker thread until the call ends. Any exception arrives
                 ' wrapped in AggregateException, which is caught below to show the inner message.
                 Dim result = Task.Run(Function() _
-                                          Common_Objects.CommonFunctions.GetPaymentCheckImagesFromApi(reqModel)).Result
+                                          provider.GetPaymentImages(reqModel)).Result
                 If result Is Nothing Then
                     DevExpress.XtraEditors.XtraMessageBox.Show(String.Format("There is no image for check number {0} available to download yet.", ar.RefNumber), "No available Check Image", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Return Nothing

@@ -1,6 +1,7 @@
 Imports Caliber.BelteLin
 Imports Caliber.Common_Objects
 Imports Caliber.CaliberData
+Imports PostingCode = CaliberData.PostingCode
 Imports AlmeVo
 Imports AlmeVo.Enums
 Imports Microsoft.VisualBasic.ApplicationServices
@@ -27,7 +28,7 @@ Partial Public Class frmBilling
             Dim gotBatchID As Boolean
             Dim BatchID As Integer
             Dim ARTransactions As New ArrayList
-            gotBatchID = GetNextBatchID(5, "Billing", Now, "", DT, BatchID, strMsg)
+            gotBatchID = BelteLin.Globals.GetNextBatchID(5, "Billing", Now, "", DT, BatchID, strMsg)
             If gotBatchID = False Then
                 MsgBox(strMsg, MsgBoxStyle.Information, gBrandName)
             End If
@@ -63,7 +64,7 @@ Partial Public Class frmBilling
                         End If
 
                         Dim newGroupId As Integer = gCore.UnitAccounts.GetGroupIDByUnitAccountID(newAR.UnitAccountID)
-                        newAR.CostCenterID = newAR.PostingCode.get_CostCenterIDByGroup(newGroupId)  'Initally, cost center ID is based on the posting code.
+                        newAR.CostCenterID = newAR.PostingCode.CostCenterIDByGroup(newGroupId)  'Initally, cost center ID is based on the posting code.
 
                         Dim newCostCenterID As Integer = 0
                         newCostCenterID = iNull(dr("Cost Center")) 'Now, if a different cost center ID was selected in the spreadsheet entry form, use that instead...
@@ -202,7 +203,7 @@ Partial Public Class frmBilling
                     tp.PostingDate = ar.PostingDate
                     tp.PostingCode = ar.PostingCode
                     tp.AddToDepositSlip = ar.AddToDepositSlip
-                    tp.Source = GeneralLedgerEntry.GLSources.None
+                    tp.Source = CaliberData.GeneralLedgerEntry.GLSources.None
                     passedClient = ar.ClientID
                     passedPC = ar.PostingCodeID
                     postingDate = ar.PostingDate

@@ -320,7 +320,7 @@ Partial Public Class frmBillingEntry
         If (e.ColumnIndex >= 0 And e.RowIndex >= 0) = False Then Exit Sub
 
         If (e.ColumnIndex = dgMain.Columns.IndexOf(colPostingDate)) And Not dgMain.Rows(e.RowIndex).Cells(e.ColumnIndex).ReadOnly Then
-            Dim frm As New Global.AP.frmCalendar
+            Dim frm As New Global.APVBCheckPrinting.frmCalendar
             ' Start the calendar on today unless the cell already holds a date.
             Dim dtSelect As Date = Today
             Dim rect As Rectangle = dgMain.GetCellDisplayRectangle(e.ColumnIndex, e.RowIndex, True)

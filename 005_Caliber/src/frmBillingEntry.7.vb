@@ -111,7 +111,7 @@ Partial Public Class frmBillingEntry
                     If sTemp.StartsWith("FontSize=") Then
                         ' Header height is set to the first row's height so the headers scale with
                         ' the new font. It is left alone when the grid has no rows.
-                        dgMain.Font = New Drawing.Font(dgMain.Font.FontFamily, xNullFunctions.iNull(glKVP(1), 0, True), FontStyle.Regular)
+                        dgMain.Font = New System.Drawing.Font(dgMain.Font.FontFamily, xNullFunctions.iNull(glKVP(1), 0, True), FontStyle.Regular)
                         If dgMain.Rows.Count > 0 Then dgMain.ColumnHeadersHeight = dgMain.Rows(0).Height
                     End If
                 End If
@@ -433,7 +433,7 @@ Partial Public Class frmBillingEntry
             Next
             arColumns = arNewColumnsList
             ' nudFont.Value is Decimal, so it is converted to Single for the Font constructor.
-            dgMain.Font = New Drawing.Font(dgMain.Font.FontFamily, Convert.ToSingle(frm.nudFont.Value), FontStyle.Regular)
+            dgMain.Font = New System.Drawing.Font(dgMain.Font.FontFamily, Convert.ToSingle(frm.nudFont.Value), FontStyle.Regular)
             If dgMain.Rows.Count > 0 Then dgMain.ColumnHeadersHeight = dgMain.Rows(0).Height
         End If
     End Sub

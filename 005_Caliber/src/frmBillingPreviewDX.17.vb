@@ -47,11 +47,80 @@ Partial Class frmBillingPreviewDX
         End Sub
     End Class
 
+    ''' <summary>
+    ''' The grouped post's shared state under the names the posting code gives it: the groups, their
+    ''' results and messages, the finished count and its lock. Run posts one group through bi.
+    ''' </summary>
+    Friend NotInheritable Class cProcessArGroup
+        Private ReadOnly mBody As New bi
+
+        Public Sub New(owner As frmBillingPreviewDX)
+            mBody.ow = owner
+        End Sub
+
+        Public Property TGroups As List(Of List(Of Common_Objects.ARTransaction))
+            Get
+                Return mBody.oo
+            End Get
+            Set(value As List(Of List(Of Common_Objects.ARTransaction)))
+                mBody.oo = value
+            End Set
+        End Property
+
+        Public Property TGroupsCount As Integer
+            Get
+                Return mBody.ov
+            End Get
+            Set(value As Integer)
+                mBody.ov = value
+            End Set
+        End Property
+
+        Public Property TProcesses As Common_Objects.TransactionProcess()
+            Get
+                Return mBody.oq
+            End Get
+            Set(value As Common_Objects.TransactionProcess())
+                mBody.oq = value
+            End Set
+        End Property
+
+        Public Property TMessages As String()
+            Get
+                Return mBody.op
+            End Get
+            Set(value As String())
+                mBody.op = value
+            End Set
+        End Property
+
+        Public Property TGroupsFinished As Integer
+            Get
+                Return mBody.ou
+            End Get
+            Set(value As Integer)
+                mBody.ou = value
+            End Set
+        End Property
+
+        Public Property [SyncLock] As Object
+            Get
+                Return mBody.os
+            End Get
+            Set(value As Object)
+                mBody.os = value
+            End Set
+        End Property
+
+        Public Sub Run(i As Integer, state As System.Threading.Tasks.ParallelLoopState)
+            mBody.ox(i, state)
+        End Sub
+    End Class
+
     Public Delegate Sub AddRowEventHandler(ByRef br As Common_Objects.BillingTransactionRecord, calctotals As Boolean)
     Public Delegate Sub AddRowsEventHandler(ByRef br As Common_Objects.BillingRecord)
     Public Delegate Sub DEL_ClearChildNodes(tv As ControlsLib.DJTreeView, e As DevExpress.XtraTreeList.Nodes.TreeListNode)
     Private Delegate Sub DEL_ClearDGRows()
-    Private Delegate Sub DEL_CloseFrmStatus()
     Private Delegate Sub DEL_CreateCells(dg As ControlsLib.DJDataGridView, dgr As ControlsLib.DJDataGridViewRow, obj As Object())
     Private Delegate Sub DEL_DGMainResumeLayout()
     Private Delegate Sub DEL_DGMainSuspendLayout()
@@ -65,7 +134,6 @@ Partial Class frmBillingPreviewDX
     Public Delegate Function DEL_GetDGRTag(dg As ControlsLib.DJDataGridView, dgr As System.Windows.Forms.DataGridViewRow) As Object
     Public Delegate Function DEL_GetDGRow(dg As System.Windows.Forms.DataGridView, index As Integer) As System.Windows.Forms.DataGridViewRow
     Public Delegate Function DEL_GetDGRows(dg As ControlsLib.DJDataGridView) As List(Of System.Windows.Forms.DataGridViewRow)
-    Private Delegate Function DEL_GetFRMStatus() As Common_Objects.frmStatus
     Public Delegate Function DEL_GetNodeTag(tv As ControlsLib.DJTreeView, e As DevExpress.XtraTreeList.Nodes.TreeListNode) As Object
     Private Delegate Sub DEL_RefreshDG()
     Private Delegate Sub DEL_RemoveDGRow(dg As ControlsLib.DJDataGridView, dgr As System.Windows.Forms.DataGridViewRow)

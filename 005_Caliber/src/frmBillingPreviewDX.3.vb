@@ -420,4 +420,17 @@ Partial Public Class frmBillingPreviewDX
             LoggingService.MethodTimeLogger.Log(MethodBase.GetCurrentMethod(), timer.ElapsedMilliseconds, "AR.Billing Preview")
         End Try
     End Sub
+    ' The posting workers: the grouped post runs PostEntriesGroupedThreaded off the UI thread, and
+    ' either run ends in PostFinished, back on the UI thread, which hides the progress window.
+    Private Sub BGWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+        PostEntriesGroupedThreaded()
+    End Sub
+
+    Private Sub PostEntrieRunCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+        PostFinished()
+    End Sub
+
+    Private Sub RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+        PostFinished()
+    End Sub
 End Class

@@ -324,7 +324,7 @@ Partial Public Class frmBillingPreviewDX
             mFPrg.SetProgress("Sorting", 100)
 
             ' now, prepare the group by client and by postingcode
-            Dim lst As New cProcessArGroup
+            Dim lst As New cProcessArGroup(Me)
             lst.TGroups = New List(Of List(Of ARTransaction))()
             Dim LastPostingCode As Integer = 0
             Dim LastClientId As Integer = 0

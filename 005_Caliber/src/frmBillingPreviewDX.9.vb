@@ -230,7 +230,7 @@ Partial Public Class frmBillingPreviewDX
             Const ReportSubTitle As String = ""
             Dim ReportError As String = ""
 
-            Dim oReport As New Reports.DataGridReport(New CaliberData.ConnectionParameters(CaliberData.Globals.DT.ConnectionString, CaliberData.Globals.DT.URL, CaliberData.Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), Me.dgMain, ReportTitle, ReportSubTitle, 1)
+            Dim oReport As New Reports.DataGridReport(New CaliberData.ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), Me.dgMain, ReportTitle, ReportSubTitle, 1)
 
             Cursor.Current = Cursors.WaitCursor
             ' Lets the wait cursor appear before the report runs.

@@ -179,7 +179,7 @@ Partial Public Class frmBillingRecord
     ''' clnt must not be Nothing, because its MainModule is read before any null check. Passing
     ''' Nothing for br opens a new record with defaults.
     ''' </summary>
-    Public Sub LoadForm(ByRef clnt As Client, ByRef br As BillingRecord, ByVal bEditable As Boolean)
+    Public Sub LoadForm(ByRef clnt As Client, ByRef br As BillingRecord, Optional ByVal bEditable As Boolean = True)
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod, "AR.Billing Entry", clnt, br, bEditable)
         Dim Timer As Stopwatch = Stopwatch.StartNew
         Try

@@ -260,7 +260,7 @@ Public Class frmCDPaymentViewer
             ' The Payment is kept on the row's Tag, and frmCDViewPayment is handed it back from
             ' there.
             row.Tag = cpay
-            Dim frm As New AP.frmCDViewPayment(Caliber.Globals.DT)
+            Dim frm As New APVBCheckPrinting.frmCDViewPayment(Caliber.Globals.DT, SharedObjects.Globals.gUsr)
             frm.Parentdg = dgMain
             frm.Payment = DirectCast(dgMain.SelectedRows(0).Tag, APClasses.Payment)
             frm.LoadPayment(DirectCast(dgMain.SelectedRows(0).Tag, APClasses.Payment).PaymentID)
@@ -449,7 +449,7 @@ Public Class frmCDPaymentViewer
                         dt_All = False
                         ' The string is converted to a Date before a month is subtracted, so in
                         ' January this gives 12/1 of the previous year.
-                        dt_Start = (DateAdd(DateInterval.Month, -1, Now.Month & "/1/" & Now.Year)).ToShortDateString
+                        dt_Start = (DateAdd(DateInterval.Month, -1, CDate(Now.Month & "/1/" & Now.Year))).ToShortDateString
                         dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Month, 1, dt_Start)) & " 11:59:59 PM"
                     Case "rdThisQuarter"
                         dt_All = False

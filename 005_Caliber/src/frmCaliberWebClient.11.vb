@@ -221,6 +221,109 @@ Partial Public Class frmCaliberWebClient
 
     End Sub
 
+    ' Column order lists: the arrows move the selected column and save, as on frmCaliberWebMaster.
+    Private Sub lstDLCCOrder_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstDLCCOrder.SelectedIndexChanged
+        pCCUp.Enabled = lstDLCCOrder.SelectedIndex > 0
+        pCCDown.Enabled = lstDLCCOrder.SelectedIndex < lstDLCCOrder.Items.Count - 1
+    End Sub
+
+    Private Sub pCCUp_Click(sender As Object, e As EventArgs) Handles pCCUp.Click
+        MoveOrderItem(lstDLCCOrder, -1)
+        DirectoryListing_ClientContact_SettingChanged(sender, e)
+    End Sub
+
+    Private Sub pCCDown_Click(sender As Object, e As EventArgs) Handles pCCDown.Click
+        MoveOrderItem(lstDLCCOrder, 1)
+        DirectoryListing_ClientContact_SettingChanged(sender, e)
+    End Sub
+
+    Private Sub lstDLCOrder_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstDLCOrder.SelectedIndexChanged
+        pCUp.Enabled = lstDLCOrder.SelectedIndex > 0
+        pCDown.Enabled = lstDLCOrder.SelectedIndex < lstDLCOrder.Items.Count - 1
+    End Sub
+
+    Private Sub pCUp_Click(sender As Object, e As EventArgs) Handles pCUp.Click
+        MoveOrderItem(lstDLCOrder, -1)
+        DirectoryListing_Contact_SettingChanged(sender, e)
+    End Sub
+
+    Private Sub pCDown_Click(sender As Object, e As EventArgs) Handles pCDown.Click
+        MoveOrderItem(lstDLCOrder, 1)
+        DirectoryListing_Contact_SettingChanged(sender, e)
+    End Sub
+
+    ' Same rules as frmCaliberWebMaster: checked boxes (their Tag is the column key) are kept in
+    ' lst in the user's order, joined with "|"; address parts give way to the one-line address.
+    Private Function BuildColumnOrderString(pnl As Panel, lst As ControlsLib.TGListBox) As String
+        Dim boxes As New List(Of ControlsLib.TGCheckBox)
+        For Each ctl As Control In pnl.Controls
+            If TypeOf ctl Is Panel Then
+                boxes.AddRange(ctl.Controls.OfType(Of ControlsLib.TGCheckBox))
+            ElseIf TypeOf ctl Is ControlsLib.TGCheckBox Then
+                boxes.Add(ctl)
+            End If
+        Next
+        For Each chk As ControlsLib.TGCheckBox In boxes
+            If chk.Tag Is Nothing OrElse chk.Tag.ToString = "" Then Continue For
+            Dim sValue As String = chk.Tag.ToString
+            If chk.Checked And Not lst.Items.Contains(sValue) Then
+                lst.Items.Add(sValue)
+            ElseIf Not chk.Checked And lst.Items.Contains(sValue) Then
+                lst.Items.Remove(sValue)
+            End If
+        Next
+
+        If pnl Is pnlDLCC Then
+            If lst.Items.Contains("term") Then
+                lst.Items.Remove("startdate")
+                lst.Items.Remove("enddate")
+            End If
+            RemoveAddressParts(lst, "", chkDLCCOneLine.Checked)
+        ElseIf pnl Is pnlDLC Then
+            RemoveAddressParts(lst, "unit", chkDLCUnitOneLine.Checked)
+            RemoveAddressParts(lst, "mailing", chkDLCMailingOneLine.Checked)
+        End If
+
+        Return String.Join("|", lst.Items.Cast(Of Object).Select(Function(s) s.ToString))
+    End Function
+
+    Private Sub RemoveAddressParts(lst As ControlsLib.TGListBox, prefix As String, oneLine As Boolean)
+        If oneLine Then
+            For Each part As String In {"address1", "address2", "unitnumber", "lotnumber", "city", "state", "zipcode", "country"}
+                lst.Items.Remove(prefix & part)
+            Next
+        Else
+            lst.Items.Remove(prefix & "address")
+        End If
+    End Sub
+
+    ' "key:A|key:D" per sort level (D when its Desc box is checked); index 0 means no sort and a
+    ' level counts only when every level above it is set.
+    Private Function BuildOrderByString(pnl As Panel) As String
+        If pnl Is pnlDLCC Then
+            Return BuildOrderByLevels({cboCCOrderBy1, cboCCOrderBy2, cboCCOrderBy3}, {chkDLCCDesc1, chkDLCCDesc2, chkDLCCDesc3})
+        End If
+        Return BuildOrderByLevels({cboCOrderBy1, cboCOrderBy2, cboCOrderBy3}, {chkDLCDesc1, chkDLCDesc2, chkDLCDesc3})
+    End Function
+
+    Private Function BuildOrderByLevels(cbos As ControlsLib.BMComboBox(), descs As ControlsLib.TGCheckBox()) As String
+        Dim sReturn As String = ""
+        For i As Integer = 0 To cbos.Length - 1
+            If cbos(i).SelectedIndex <= 0 Then Exit For
+            sReturn &= IIf(sReturn = "", "", "|") & cbos(i).SelectedItem & ":" & IIf(descs(i).Checked, "D", "A")
+        Next
+        Return sReturn
+    End Function
+
+    Private Sub MoveOrderItem(lst As ControlsLib.TGListBox, offset As Integer)
+        If lst.SelectedItem Is Nothing Then Exit Sub
+        Dim x As Integer = lst.SelectedIndex
+        Dim sel As String = lst.SelectedItem.ToString
+        lst.Items.RemoveAt(x)
+        lst.Items.Insert(x + offset, sel)
+        lst.SelectedItem = sel
+    End Sub
+
 #End Region
 
 End Class

@@ -18,7 +18,6 @@ Partial Public Class frmCaliberWebClient : Inherits DevExpress.XtraEditors.XtraF
 
     Dim bReadOnly As Boolean = False
 
-    Private ds = New DataSet
 
     Public Sub New(ByRef clnt As Common_Objects.Client)
         InitializeComponent()

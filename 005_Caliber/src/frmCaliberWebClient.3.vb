@@ -6,7 +6,6 @@ Imports AlmeVo.xNullFunctions
 Partial Public Class frmCaliberWebClient
     Inherits DevExpress.XtraEditors.XtraForm
 
-    Dim ds As DataSet
 
     Private Sub LoadClientSettings()
         clientSettings = New Common_Objects.CaliberWebSettings

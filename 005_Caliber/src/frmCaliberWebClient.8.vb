@@ -339,7 +339,7 @@ Partial Public Class frmCaliberWebClient
                             ' saving.
                             wl.WebLinkID = 0
                             wl.CategoryID = iNewCatID
-                            wl.Save()
+                            wl.Save("")
                         Next
                     End If
                 End If

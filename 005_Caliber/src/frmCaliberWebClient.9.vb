@@ -33,7 +33,7 @@ Partial Public Class frmCaliberWebClient
         ' VB converts True to -1, so Math.Abs turns each checkbox into 0 or 1. The result is 0 for
         ' neither box, 2 for owners only, 4 for client contacts only and 6 for both. This replaces
         ' the starting value of 3.
-        iAuthType = 2 * Math.Abs(f.chkOwners.Checked) + 4 * Math.Abs(f.chkClientContacts.Checked)
+        iAuthType = 2 * Math.Abs(CInt(f.chkOwners.Checked)) + 4 * Math.Abs(CInt(f.chkClientContacts.Checked))
         Dim pp As TreeListNode = pn.ParentNode
         If pp IsNot Nothing Then
             ' A parent node coming back means the parent's security is below the requested level.
@@ -315,7 +315,7 @@ Partial Public Class frmCaliberWebClient
                         If .ClientID Then
                             .SaveSettings(mAllPaymentProviders)
                         Else
-                            If curClient IsNot Nothing Then .SavePaymentProviderSettings(curClient.ClientID, mAllPaymentProviders)
+                            If curClient IsNot Nothing Then .SavePaymentProviderSettings(curClient.ClientID, mAllPaymentProviders, "")
                         End If
                     End With
                 End If

@@ -48,7 +48,7 @@ Partial Public Class frmCaliberWebClient
     Private ccSettings As Common_Objects.CaliberWebCCSettings
     Private rootNode As TreeListNode
     Private rootLinkNode As TreeListNode
-    Private ds As System.Data.DataSet
+    Private ds As System.Data.DataSet = New DataSet
 
     Private dloContact As Common_Objects.DirectoryListingOption
 

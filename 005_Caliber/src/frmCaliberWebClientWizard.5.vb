@@ -435,7 +435,7 @@ Partial Public Class frmCaliberWebClientWizard
 
 	Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
 		' Any view other than Client saves the master settings.
-		If mViewType = ViewType.Client Then
+		If mViewType = CaliberWebSettingsWizardHelper.ViewType.Client Then
 			saveClient()
 		Else
 			saveMaster()

@@ -287,4 +287,19 @@ Partial Public Class frmCaliberWebMaster
 
         bIsLoading = False
     End Sub
+
+    ' A grid cell value read as data: DBNull becomes Nothing.
+    Private Function xNull(value As Object) As Object
+        If value Is Nothing OrElse IsDBNull(value) Then Return Nothing
+        Return value
+    End Function
+
+    ' SQL literal text for a value (dir 1 writes, as the xNullFunctions do): Booleans as 1/0,
+    ' text quoted, dates as dates, other values as integers; Nothing/DBNull as NULL.
+    Private Function sqr(value As Object, dir As Integer) As String
+        If TypeOf value Is Boolean Then Return CStr(xNullFunctions.bNull(value, dir))
+        If TypeOf value Is String Then Return xNullFunctions.sNull(value, dir)
+        If TypeOf value Is Date Then Return CStr(xNullFunctions.dNull(value, dir))
+        Return CStr(xNullFunctions.iNull(value, dir))
+    End Function
 End Class

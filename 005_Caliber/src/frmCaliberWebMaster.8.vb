@@ -318,8 +318,8 @@ Partial Public Class frmCaliberWebMaster
         '  Owners:				            2^1 = 2
         '  Advisors:		       Not implemented so far
         '  Client Contacts:     2^2 = 4
-        AuthType = (2 * Math.Abs(f.chkOwners.Checked)) _
-                 + (4 * Math.Abs(f.chkClientContacts.Checked))
+        AuthType = (2 * Math.Abs(CInt(f.chkOwners.Checked))) _
+                 + (4 * Math.Abs(CInt(f.chkClientContacts.Checked)))
 
         'First, examine the passed-in node (i.e. the parent of the node being manipulated)
         'and compare its tags with the user's selections in the form. If it contains all the

@@ -58,7 +58,7 @@ Public Class frmCaliberWebSettings
         ' Read-only mode locks every control except Cancel, relabels Cancel as Close and hides
         ' Save, so nothing can be written back.
         If bReadOnly Then
-            Functions.RecurseReadonlyControls(Me, btnCancel)
+            SharedObjects.Functions.RecurseReadonlyControls(Me, btnCancel)
             btnCancel.Text = "Close"
             btnSave.Visible = False
         End If

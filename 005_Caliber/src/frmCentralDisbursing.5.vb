@@ -243,7 +243,7 @@ Outahere:
 
         Try
             ' Repaints the gradient over the whole client area on every paint.
-            Functions.PaintGradient(Me.ClientRectangle, e)
+            ThemeTools.Functions.PaintGradient(Me.ClientRectangle, e)
         Catch ___ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod, ___ex)
             Throw

@@ -227,7 +227,7 @@ Partial Public Class frmChangeClientDetailsInfo
 
     Private Sub btnConfigArchFeeTypes_Click(sender As Object, e As EventArgs) Handles btnConfigArchFeeTypes.Click
         Dim temp As DataGridViewRow
-        Dim dc As ControlsLib.BMDataGrid
+        Dim dc As ControlsLib.DJDataGridView
         dc = Me.dgArchFeeTypes
         If dc.SelectedRows.Count = 0 Then Exit Sub
 
@@ -282,7 +282,7 @@ Partial Public Class frmChangeClientDetailsInfo
     End Sub
 
     Private Sub frmChangeClientDetailsInfo_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
-        PaintGradient(Me.ClientRectangle, e)
+        ThemeTools.Functions.PaintGradient(Me.ClientRectangle, e)
     End Sub
 
     ''' <summary>
@@ -290,7 +290,7 @@ Partial Public Class frmChangeClientDetailsInfo
     ''' attached to XtraTabPage controls.
     ''' </summary>
     Private Sub tpArch_Paint(sender As Object, e As PaintEventArgs) Handles tpArch.Paint, tpBillingAddress.Paint, tpCaliberMobile.Paint, tpClientLogo.Paint, tpCompliance.Paint, tpCustomFields.Paint, tpOfficialAddress.Paint
-        PaintGradient(DirectCast(sender, DevExpress.XtraTab.XtraTabPage).ClientRectangle, e)
+        ThemeTools.Functions.PaintGradient(DirectCast(sender, DevExpress.XtraTab.XtraTabPage).ClientRectangle, e)
     End Sub
 
     Private Sub chkOverrideDefaultWOTemplate_CheckedChanged(sender As Object, e As EventArgs) Handles chkOverrideDefaultWOTemplate.CheckedChanged

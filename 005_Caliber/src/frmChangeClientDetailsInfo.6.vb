@@ -4,7 +4,6 @@ Imports System.Drawing.Printing
 Imports DevExpress.XtraEditors
 Imports DevExpress.XtraTab
 Imports AlmeVo.Enums
-Imports APClasses.Globals
 Imports ArcClasses
 Imports Common_Objects
 Imports ToolTips

@@ -326,7 +326,7 @@ Partial Public Class frmChangeCorpClientAccountingInfo
             Me.btnSave.Visible = False
             btnCancel.Text = "Close"
             Me.Text = "View Client Info"
-            Call RecurseReadonlyControls(Me, btnCancel)
+            Call SharedObjects.Functions.RecurseReadonlyControls(Me, btnCancel)
 
             ' The read-only pass above disables the tax ID button, so a user with either tax ID
             ' role gets it back as View.
@@ -338,7 +338,7 @@ Partial Public Class frmChangeCorpClientAccountingInfo
 
         If bEditOnly = True Then
             'set form to read only
-            Call RecurseReadonlyControls(Me, txtClientName)
+            Call SharedObjects.Functions.RecurseReadonlyControls(Me, txtClientName)
 
             'reset the save button
             Me.btnSave.Enabled = True

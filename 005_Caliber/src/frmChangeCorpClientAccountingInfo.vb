@@ -48,7 +48,6 @@ Partial Public Class frmChangeCorpClientAccountingInfo
     Private mCS As ClientCouponSetting
     Private mARCFDataObjects As ArrayList
 
-    Private bIsLoading As Boolean
     Private mCurCorpAccountingPayee As APClasses.Vendor
 
 

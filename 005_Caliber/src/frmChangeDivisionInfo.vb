@@ -210,7 +210,7 @@ Public Class frmChangeDivisionInfo
                 End If
                 cboDivisionTypes.Items.Remove(l)
                 ' delete object link for division type from database
-                sSQL = "EXEC DeleteObject " & ObjectType.DivisionType & ", " & iNull(l.Value, 1, True) & ", " & iNull(gUsr.RefID, 1, True)
+                sSQL = "EXEC DeleteObject " & ObjectTypes.DivisionType & ", " & iNull(l.Value, 1, True) & ", " & iNull(gUsr.RefID, 1, True)
                 DT.ExecuteSQL(sSQL, sErr, Nothing)
             End If
         End If

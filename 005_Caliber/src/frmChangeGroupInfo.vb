@@ -158,12 +158,12 @@ Public Class frmChangeGroupInfo
             End If
         End If
         If bIsReadOnly Then
-            RecurseReadonlyControls(Me, btnCancel)
+            SharedObjects.Functions.RecurseReadonlyControls(Me, btnCancel)
             btnCancel.Text = "Close"
             btnSave.Visible = False
         End If
         If bIsEditOnly Then
-            RecurseReadonlyControls(Me, txtGroupName)
+            SharedObjects.Functions.RecurseReadonlyControls(Me, txtGroupName)
             btnSave.Enabled = True
             btnCancel.Enabled = True
         End If

@@ -55,7 +55,7 @@ Public Class frmChangeGroupSettings
         ' In read-only mode Save is hidden and Cancel becomes Close, so nothing can be written
         ' back.
         If bReadOnly Then
-            Functions.RecurseReadonlyControls(Me, btnCancel)
+            SharedObjects.Functions.RecurseReadonlyControls(Me, btnCancel)
             btnCancel.Text = "Close"
             btnSave.Visible = False
         End If

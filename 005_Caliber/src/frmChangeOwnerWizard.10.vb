@@ -9,7 +9,6 @@ Imports System.Linq
 Partial Public Class frmChangeOwnerWizard
     Inherits DevExpress.XtraEditors.XtraForm
 
-    Public Delegate Sub PostedEventHandler()
 
     <Serializable()>
     Private Class ChangeOfOwnerSettings

@@ -155,7 +155,7 @@ Partial Public Class frmChangeOwnerWizard
             Dim problemStatuses As New List(Of ProblemStatus)
             Dim ds As New DataSet
             Dim sqlToLoad As String = "EXEC [LoadProblemStatuses]"
-            bReturned = gDT.SelectFill(sqlToLoad, "s", ds, strError)
+            bReturned = DT.SelectFill(sqlToLoad, "s", ds, strError)
 
             If Not bReturned Then
                 MsgBox(strError, MsgBoxStyle.Exclamation, gBrandName)

@@ -83,7 +83,7 @@ Partial Public Class frmChangeOwnerWizard
         If DT.SelectFill(lsSQL, "Con", loDataSet, lsError) Then
             For Each loDatarow As DataRow In loDataSet.Tables("Con").Rows
                 Dim loDGVRow As New DataGridViewRow
-                Dim loContact As New Contact(DT, loDatarow, False)
+                Dim loContact As New Contact(New ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr), loDatarow, False)
                 Dim loUnitAccountContact As New UnitAccountContact
                 loUnitAccountContact.UnitAccountContactID = AlmeVo.xNullFunctions.iNull(loDatarow("UnitAccountContactID"), 0)
                 ' Contacts are attached to the new unit account but keep their existing

@@ -318,7 +318,7 @@ getOut:
 
     Private Sub AddNewEntryToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AddNewEntryToolStripMenuItem.Click
         Dim frmAddNew As New frmAREntryCOE(oldUnitAccount, curTAcct, oldUnitAccount.ClientID, oldUnitAccount.GroupID)
-        frmAddNew.LoadForm()
+        frmAddNew.LoadForm(Nothing)
         If frmAddNew.ShowDialog = DialogResult.OK Then
             ' Add the new entry
             For Each curARTrans As ARTransaction In frmAddNew.ARTransactions
@@ -365,7 +365,7 @@ getOut:
 
     Private Sub NewTransactionToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles NewTransactionToolStripMenuItem.Click
         Dim frmAddNew As New frmAREntryCOE(newUnitAccount, curTAcct, oldUnitAccount.ClientID, oldUnitAccount.GroupID)
-        frmAddNew.LoadForm()
+        frmAddNew.LoadForm(Nothing)
         If frmAddNew.ShowDialog = DialogResult.OK Then
             ' Add the new entry
             For Each curARTrans As ARTransaction In frmAddNew.ARTransactions

@@ -85,7 +85,7 @@ Public Class frmChangeUnitInformation
         ' Without full edit rights, every control but Cancel turns read-only and Save is hidden.
         ' The working-capital role reopens only the two capital fields and Save.
         If Not gUsr.CheckRoleProperty("Manage Unit Info") Then
-            RecurseReadonlyControls(Me, btnCancel)
+            SharedObjects.Functions.RecurseReadonlyControls(Me, btnCancel)
             btnCancel.Text = "Close"
             btnSave.Visible = False
             If gUsr.CheckRoleProperty("Manage Unit Working Capital") Then
@@ -99,7 +99,7 @@ Public Class frmChangeUnitInformation
         ' always ends with the limited set. It re-locks everything, then reopens annex date, drive
         ' order, parking spaces and rental.
         If gUsr.AllowedRoleProperties.Contains("Manage Unit Info (limited)") Then
-            RecurseReadonlyControls(Me, btnCancel)
+            SharedObjects.Functions.RecurseReadonlyControls(Me, btnCancel)
             dpAnnexDate.ReadOnly = False
             txtDriveOrder.ReadOnly = False
             txtParkingSpaces.ReadOnly = False
@@ -207,7 +207,7 @@ Public Class frmChangeUnitInformation
             RaiseEvent UnitUpdated()
 
             'raise DetailChanged on UnitDetails via EventFactory
-            Factory.RaiseUnitDetailChangedEvent()
+            EventFactory.Factory.RaiseUnitDetailChangedEvent()
         End If
 
         'if vacant changed true then update all other GROUP units (assume same client) that have same owner so they are also marked as vacant:
@@ -398,14 +398,14 @@ Public Class frmChangeUnitInformation
     End Sub
 
     Private Sub frmUnitDetails_Paint(sender As Object, e As PaintEventArgs) Handles MyBase.Paint
-        PaintGradient(Me.ClientRectangle, e)
+        ThemeTools.Functions.PaintGradient(Me.ClientRectangle, e)
     End Sub
 
     Private Sub chkActive_CheckedChanged(sender As Object, e As EventArgs) Handles chkActive.CheckedChanged
         If bIsLoading Then Exit Sub
     End Sub
     Private Sub pbHelpDuplicate_Click(sender As Object, e As EventArgs) Handles pbHelpDuplicate.Click
-        GetNaviToolTip(sender)
+        ToolTips.ToolTipFunctions.GetNaviToolTip(sender)
     End Sub
 
 End Class

@@ -38,7 +38,7 @@ Partial Public Class frmChartofAccounts
                     ' Reloads the account by ID from DT, and Bank and ClientID are read from that
                     ' result rather than from the grid's Tag object. If the account or its bank is
                     ' missing, nothing happens.
-                    Dim acc As Common_Objects.Account = Common_Objects.CommonFunctions.GetAccount(cAccount.AccountID, Data:=DT)
+                    Dim acc As Common_Objects.Account = Common_Objects.CommonFunctions.GetAccount(cAccount.AccountID, DT)
                     If Not acc Is Nothing AndAlso Not acc.Bank Is Nothing Then
 
                         Dim lockbox As String = Common_Objects.CommonFunctions.GetLockbox(acc.ClientID, acc.Bank.BankID)
@@ -91,7 +91,7 @@ Partial Public Class frmChartofAccounts
 
                         Dim doNotProcessList As New List(Of Date)
 
-                        Dim bankAccount As Common_Objects.Account = Common_Objects.CommonFunctions.GetAccount(cAccount.AccountID, Data:=DT)
+                        Dim bankAccount As Common_Objects.Account = Common_Objects.CommonFunctions.GetAccount(cAccount.AccountID, DT)
                         If Not bankAccount Is Nothing AndAlso Not bankAccount.Bank Is Nothing Then
                             Dim tempFile As String = Common_Objects.CommonFunctions.GetTempFileName(".pdf")
                             tempFile = gUserSettingsPath & "\temp\" & tempFile
@@ -144,7 +144,7 @@ Partial Public Class frmChartofAccounts
                             ' Blocks the UI thread until the provider returns. A failure inside
                             ' the task reaches the inner Catch wrapped in an AggregateException
                             ' and is shown as the generic retrieval message.
-                            Dim fileResponse As Caliber.BankingIntegration.Models.BankStatementFileResponse = Threading.Tasks.Task.Run(Of Caliber.BankingIntegration.Models.BankStatementFileResponse)(Function() bankAccountProvider.GetBankStatementV2(req)).Result
+                            Dim fileResponse As Caliber.BankingIntegration.Models.BankStatementFileResponse = Threading.Tasks.Task.Run(Of Caliber.BankingIntegration.Models.BankStatementFileResponse)(Function() bankAccountProvider.GetBankStatementById(req)).Result
 
                             Using fs As New IO.FileStream(tempFile, IO.FileMode.Create)
                                 ' FileContents must be Base64. Malformed text raises a
@@ -304,7 +304,7 @@ Partial Public Class frmChartofAccounts
                                     stmtDate = cRequest(1)
                                 End If
 
-                                Dim cVault As New AutomatedBankingIntegration(DT.ConnectionString, DT.URL, DT.ConnectionType)
+                                Dim cVault As New AutomatedBankingIntegration(DT.ConnectionString, DT.URL, DT.ConnectionType, "")
                                 Dim strTempFolder As String = gUserSettingsPath & "\temp\"
                                 Dim strServerTempFile As String = ""
                                 Dim strBlob64 As String = ""
@@ -375,7 +375,7 @@ Partial Public Class frmChartofAccounts
                                 Dim strError As String = ""
                                 Dim aBLOB() As Byte = Nothing
                                 Dim tempFile As String = Common_Objects.CommonFunctions.GetTempFileName(".pdf")
-                                If DT.DownloadObject(strTable:="BankStatements", strIDFieldName:="ID", strImageField:="StatementBLOB", intID:=intStatementID, strError:=strError, Data:=aBLOB) Then
+                                If DT.DownloadObject(aBLOB, "BankStatements", "ID", "StatementBLOB", intStatementID, strError) Then
                                     ' A stored statement with zero bytes opens nothing and shows
                                     ' no message.
                                     If aBLOB.Length > 0 Then

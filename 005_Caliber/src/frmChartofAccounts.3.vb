@@ -248,7 +248,6 @@ Partial Public Class frmChartofAccounts
         End If
     End Sub
 
-    Private Delegate Function DEL_GetDG(dg As DJDataGridView) As DJDataGridView
     ''' <summary>
     ''' Returns the grid after marshalling to the UI thread when called from another thread.
     ''' </summary>
@@ -263,7 +262,6 @@ Partial Public Class frmChartofAccounts
         Return returnDG
     End Function
 
-    Private Delegate Sub DEL_CreateDGRow(dg As BMDataGridView, obj() As Object)
     Private Sub CreateDGRow_THREADSAFE(dg As BMDataGridView, obj() As Object)
         Try
             Dim d As New DEL_CreateDGRow(AddressOf CreateDGRow_THREADSAFE)
@@ -283,7 +281,6 @@ Partial Public Class frmChartofAccounts
         End Try
     End Sub
 
-    Private Delegate Sub DEL_SetTag(dg As DJDataGridView, ByRef dgvr As DJDataGridViewRow, obj As Object)
     Private Sub SetTag_THREADSAFE(dg As DJDataGridView, ByRef dgvr As DJDataGridViewRow, obj As Object)
         Dim d As New DEL_SetTag(AddressOf SetTag_THREADSAFE)
         If dg.InvokeRequired Then
@@ -293,7 +290,6 @@ Partial Public Class frmChartofAccounts
         End If
     End Sub
 
-    Private Delegate Sub DEL_SetToolStripItemEnabled(ts As DJToolStrip, tsb As ToolStripItem, enabled As Boolean)
     Private Sub SetToolStripItemEnabled_THREADSAFE(ts As DJToolStrip, tsb As ToolStripItem, enabled As Boolean)
         Dim d As New DEL_SetToolStripItemEnabled(AddressOf SetToolStripItemEnabled_THREADSAFE)
         If ts.InvokeRequired Then

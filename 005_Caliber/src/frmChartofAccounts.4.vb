@@ -300,7 +300,7 @@ Partial Public Class frmChartofAccounts
                             For i As Integer = 0 To gvCOA.RowCount - 1
                                 If CType(gvCOA.GetDataRow(i).Item("Tag"), Common_Objects.Account).ACHAccount = True AndAlso gvCOA.GetDataRow(i).Item("Tag") IsNot a Then
                                     CType(gvCOA.GetDataRow(i).Item("Tag"), Common_Objects.Account).ACHAccount = False
-                                    CType(gvCOA.GetDataRow(i).Item("Tag"), Common_Objects.Account).Save()
+                                    CType(gvCOA.GetDataRow(i).Item("Tag"), Common_Objects.Account).Save("")
                                 End If
                             Next
                         End If

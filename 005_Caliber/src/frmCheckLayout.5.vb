@@ -274,19 +274,19 @@ Partial Class frmCheckLayout
 			chkPayeeUpperCase.Checked = cs.PayeeUpperCase
 			chkQBStock.Checked = cs.UsePrePrintedCheckStock
 
-			fntClientName = New Font(cs.ClientNameFontName, Convert.ToSingle(cs.ClientNameFontSize), cs.ClientNameFontStyle)
-			fntClientPhone = New Font(cs.ClientPhoneFontName, Convert.ToSingle(cs.ClientPhoneFontSize), cs.ClientPhoneFontStyle)
-			fntClientAddress = New Font(cs.ClientAddressFontName, Convert.ToSingle(cs.ClientAddressFontSize), cs.ClientAddressFontStyle)
-			fntCheckNumber = New Font(cs.CheckNumberFontName, Convert.ToSingle(cs.CheckNumberFontSize), cs.CheckNumberFontStyle)
-			fntDate = New Font(cs.DateFontName, Convert.ToSingle(cs.DateFontSize), cs.DateFontStyle)
-			fntAddressee = New Font(cs.AddresseeFontName, Convert.ToSingle(cs.AddresseeFontSize), cs.AddresseeFontStyle)
-			fntAmount = New Font(cs.AmountFontName, Convert.ToSingle(cs.AmountFontSize), cs.AmountFontStyle)
-			fntAmountText = New Font(cs.AmountTextFontName, Convert.ToSingle(cs.AmountTextFontSize), cs.AmountTextFontStyle)
-			fntMailingAddress = New Font(cs.MailingAddressFontName, Convert.ToSingle(cs.MailingAddressFontSize), cs.MailingAddressFontStyle)
-			fntMemo = New Font(cs.MemoFontName, Convert.ToSingle(cs.MemoFontSize), cs.MemoFontStyle)
+			fntClientName = New Font(cs.ClientNameFontName, Convert.ToSingle(cs.ClientNameFontSize), CType(cs.ClientNameFontStyle, FontStyle))
+			fntClientPhone = New Font(cs.ClientPhoneFontName, Convert.ToSingle(cs.ClientPhoneFontSize), CType(cs.ClientPhoneFontStyle, FontStyle))
+			fntClientAddress = New Font(cs.ClientAddressFontName, Convert.ToSingle(cs.ClientAddressFontSize), CType(cs.ClientAddressFontStyle, FontStyle))
+			fntCheckNumber = New Font(cs.CheckNumberFontName, Convert.ToSingle(cs.CheckNumberFontSize), CType(cs.CheckNumberFontStyle, FontStyle))
+			fntDate = New Font(cs.DateFontName, Convert.ToSingle(cs.DateFontSize), CType(cs.DateFontStyle, FontStyle))
+			fntAddressee = New Font(cs.AddresseeFontName, Convert.ToSingle(cs.AddresseeFontSize), CType(cs.AddresseeFontStyle, FontStyle))
+			fntAmount = New Font(cs.AmountFontName, Convert.ToSingle(cs.AmountFontSize), CType(cs.AmountFontStyle, FontStyle))
+			fntAmountText = New Font(cs.AmountTextFontName, Convert.ToSingle(cs.AmountTextFontSize), CType(cs.AmountTextFontStyle, FontStyle))
+			fntMailingAddress = New Font(cs.MailingAddressFontName, Convert.ToSingle(cs.MailingAddressFontSize), CType(cs.MailingAddressFontStyle, FontStyle))
+			fntMemo = New Font(cs.MemoFontName, Convert.ToSingle(cs.MemoFontSize), CType(cs.MemoFontStyle, FontStyle))
 
-			fntHeader = New Font(cs.HeaderFontName, Convert.ToSingle(cs.HeaderFontSize), cs.HeaderFontStyle)
-			fntRows = New Font(cs.RowsFontName, Convert.ToSingle(cs.RowsFontSize), cs.RowsFontStyle)
+			fntHeader = New Font(cs.HeaderFontName, Convert.ToSingle(cs.HeaderFontSize), CType(cs.HeaderFontStyle, FontStyle))
+			fntRows = New Font(cs.RowsFontName, Convert.ToSingle(cs.RowsFontSize), CType(cs.RowsFontStyle, FontStyle))
 
 			mAddresseeUpDown = cs.AddresseeUpDown
 			mAddresseeLeftRight = cs.AddresseeLeftRight

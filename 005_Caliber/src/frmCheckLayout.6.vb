@@ -304,11 +304,11 @@ Partial Public Class frmCheckLayout
             If cs.Name <> "" Then
                 With cs
                     If rTop.Checked Then
-                        .Position = CheckSetting.CheckPositions.Top
+                        .Position = CheckSetting.CheckPosition.Top
                     ElseIf rMiddle.Checked Then
-                        .Position = CheckSetting.CheckPositions.Middle
+                        .Position = CheckSetting.CheckPosition.Middle
                     Else
-                        .Position = CheckSetting.CheckPositions.Bottom
+                        .Position = CheckSetting.CheckPosition.Bottom
                     End If
                     .Dimensions = cboDimensions.SelectedIndex
                     .ReturnAddressLeft = nudRALeft.Value

@@ -215,7 +215,7 @@ Public Class frmClient1096Preview2
             End If
         Next
         ' HasMorePages is never set, so each print job produces exactly one page.
-        If Not f1096 Is Nothing Then e.Graphics.DrawImage(f1096.Form1096, XPos, YPos)
+        If Not f1096 Is Nothing Then e.Graphics.DrawImage(f1096.kc, XPos, YPos)
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.Click

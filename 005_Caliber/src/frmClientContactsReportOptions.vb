@@ -682,7 +682,7 @@ Public Class frmClientContactsReportOptions
 #End Region
 
     Private Sub frmClientContactsReportOptions_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
-        Caliber.ThemeTools.Functions.PaintGradient(ClientRectangle, e)
+        ThemeTools.Functions.PaintGradient(ClientRectangle, e)
     End Sub
 
     ''' <summary>

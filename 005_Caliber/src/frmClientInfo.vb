@@ -378,7 +378,7 @@ Public Class frmClientInfo
                 MsgBox("The current user lacks sufficient privileges to access this feature.", MsgBoxStyle.Information, gBrandName)
                 Exit Sub
             End If
-            Dim fmCI As New frmChangeClientAccountingInfo(bAccountingReadonly)
+            Dim fmCI As New frmChangeCorpClientAccountingInfo(bAccountingReadonly)
             Dim result As DialogResult
             result = fmCI.ShowDialog() 'TO RETURN from change screen
             If result = DialogResult.OK Then

@@ -51,7 +51,7 @@ Public Class frmCommonAreaDetails
         ' Either role is enough to edit. This check only runs when an area was passed in, so a new
         ' area always opens editable.
         If bIsReadOnly Or Not (SharedObjects.Globals.gUsr.CheckRoleProperty("Manage Common Area Details") Or SharedObjects.Globals.gUsr.CheckRoleProperty("Manage Common Area List")) Then
-            RecurseReadonlyControls(Me, btnCancel)
+            SharedObjects.Functions.RecurseReadonlyControls(Me, btnCancel)
             btnCancel.Text = "Close"
             btnSave.Visible = False
         End If

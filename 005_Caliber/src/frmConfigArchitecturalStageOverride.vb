@@ -259,7 +259,7 @@ Public Class frmConfigArchitecturalStageOverride
     End Function
 
     Private Sub AddFee()
-        Dim frm As New frmArchitecturalFee(Nothing)
+        Dim frm As New Architectural.frmArchitecturalFee(Nothing)
         If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
             Dim af As ArcClasses.ArchitecturalFee = frm.ArchitecturalFee
             ' FeeID 0 marks a client-level fee. DeleteFee refuses any fee with FeeID > 0.
@@ -284,7 +284,7 @@ Public Class frmConfigArchitecturalStageOverride
         If dgFees.SelectedRows.Count = 0 Then Exit Sub
         Dim dgr As DataGridViewRow = dgFees.SelectedRows(0)
         Dim af As ArcClasses.ArchitecturalFee = CType(dgFees.SelectedRows(0).Tag, ArcClasses.ArchitecturalFee)
-        Dim frm As New frmArchitecturalFee(af)
+        Dim frm As New Architectural.frmArchitecturalFee(af)
         If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
             af = frm.ArchitecturalFee
             af.ClientID = mClientID

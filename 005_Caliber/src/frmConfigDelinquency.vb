@@ -554,10 +554,10 @@ Public Class frmConfigDelinquency
     End Sub
 
     Private Sub pbProcAppHelp_Click(sender As Object, e As EventArgs) Handles pbProcAppHelp.Click
-        GetNaviToolTip(sender)
+        ToolTips.ToolTipFunctions.GetNaviToolTip(sender)
     End Sub
 
     Private Sub pbChkStagesHelp_Click(sender As Object, e As EventArgs) Handles pbChkStagesHelp.Click
-        GetNaviToolTip(sender)
+        ToolTips.ToolTipFunctions.GetNaviToolTip(sender)
     End Sub
 End Class

@@ -123,7 +123,7 @@ Public Class frmConfigure1096Layouts
 
 
             '===========PRINT=========
-            e.Graphics.DrawImage(mCurr1096.Form1096, xPosReceipt, yPos)
+            e.Graphics.DrawImage(mCurr1096.kc, xPosReceipt, yPos)
         Catch ex As System.Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
             Throw

@@ -12,13 +12,13 @@ Public Class frmConfigureAssetType
         InitializeComponent()
         Icon = Favicon
 
-        mPrimaryAssetType = ptAssetType.PrimaryAssetType
+        mPrimaryAssetType = ptAssetType.AssetPrimaryType
         ' An ID below zero marks a new type, so a fresh object is built that carries only the
         ' primary type. An ID of zero keeps the passed object, but LoadForm fills saved values
         ' only when the ID is above zero.
         If ptAssetType.ID < 0 Then
             mPrimaryAsset = New PrimaryAssetType
-            mPrimaryAsset.PrimaryAssetType = mPrimaryAssetType
+            mPrimaryAsset.AssetPrimaryType = mPrimaryAssetType
         Else
             mPrimaryAsset = ptAssetType
         End If

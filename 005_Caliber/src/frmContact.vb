@@ -50,7 +50,7 @@ Public Class frmContact
     ''' <summary>
     ''' A Nothing contact creates a new one; ua may be Nothing, and then no unit address is copied.
     ''' </summary>
-    Public Sub LoadForm(ByRef cnt As CommonClasses.Contact, ByRef ua As Common_Objects.UnitAccount, ByVal bEditable As Boolean)
+    Public Sub LoadForm(ByRef cnt As CommonClasses.Contact, ByRef ua As Common_Objects.UnitAccount, Optional ByVal bEditable As Boolean = True)
         Dim bNewContact As Boolean = False
 
         If ua IsNot Nothing Then uCnt.CurrentUnit = ua.Unit

@@ -38,7 +38,7 @@ Partial Public Class frmCouponLayout
     End Sub
 
     Private Sub frmCouponLayout_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Common_Objects.Globals.pfc = GetFont("OCRA____.TTF")
+        Common_Objects.Globals.pfc = GetFont({"OCRA____.TTF"})
         OCRFont = New Font(Common_Objects.Globals.pfc.Families(0), 11.5, FontStyle.Regular)
         cboCoupDimensions.Items.Clear()
         ' The ID stored here is the CouponSizes value that doc_PrintPage switches on to place the

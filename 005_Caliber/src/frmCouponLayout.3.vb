@@ -255,7 +255,7 @@ Partial Public Class frmCouponLayout
                 Dim ms As New MemoryStream
                 ' The coupon image goes to PrintCouponStatementTest as BMP bytes, together with
                 ' the current offsets. On success fn holds the file to open.
-                bmpCoupon.Save(ms, Drawing.Imaging.ImageFormat.Bmp)
+                bmpCoupon.Save(ms, System.Drawing.Imaging.ImageFormat.Bmp)
                 Dim ba() As Byte = ms.ToArray()
                 ms.Flush()
                 ms.Close()
@@ -420,5 +420,33 @@ Partial Public Class frmCouponLayout
     End Sub
 
 #End Region
+
+    ' The room the preview gives an address block: from its text to the nearest shown item that starts
+    ' to its right within the block's lines (four text lines), else to the coupon's right edge.
+    Private Function AvailableWidth(items As ArrayList, li As LayoutItem, couponWidth As Integer) As Integer
+        Dim x As Integer = li.DataTextPoint.X
+        Dim right As Integer = couponWidth
+        If items IsNot Nothing Then
+            Dim top As Integer = li.Location.Y, bottom As Integer = top + 4 * li.DataFont.Height
+            For Each other As LayoutItem In items
+                If other Is li OrElse Not other.Show Then Continue For
+                If other.Location.X > x AndAlso other.Location.X < right AndAlso other.Location.Y >= top AndAlso other.Location.Y <= bottom Then right = other.Location.X
+            Next
+        End If
+        Return Math.Max(1, right - x)
+    End Function
+
+    ' Draws the text at pt, its font shrunk (down to 6 points) until the widest line fits width.
+    Private Sub DrawTextFitted(g As Graphics, s As String, fnt As Font, pt As Point, width As Integer)
+        Dim size As Single = fnt.Size
+        Dim f As Font = fnt
+        While size > 6 AndAlso g.MeasureString(s, f).Width > width
+            size -= 0.5F
+            If f IsNot fnt Then f.Dispose()
+            f = New Font(fnt.FontFamily, size, fnt.Style, fnt.Unit)
+        End While
+        g.DrawString(s, f, Brushes.Black, pt)
+        If f IsNot fnt Then f.Dispose()
+    End Sub
 
 End Class

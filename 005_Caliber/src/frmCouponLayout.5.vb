@@ -5,7 +5,6 @@ Imports System.Drawing.Printing
 Imports System.Drawing
 Imports DevExpress.XtraBars
 Imports System.Security.Claims
-Imports System.Windows
 Imports System.Drawing.Drawing2D
 Imports DevExpress.DXperience
 Imports iTextSharp.text.pdf

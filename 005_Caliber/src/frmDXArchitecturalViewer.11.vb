@@ -9,22 +9,6 @@ Imports Caliber.Reports
 Partial Public Class frmDXArchitecturalViewer
     Inherits XtraUserControl
 
-    Friend WithEvents gvMain As DevExpress.XtraGrid.Views.Grid.GridView
-    Friend WithEvents BarManager1 As DevExpress.XtraBars.BarManager
-    Friend WithEvents pd As System.Windows.Forms.PrintDialog
-    Friend WithEvents tsbAutoLoad As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents tsbReload As DevExpress.XtraBars.BarButtonItem
-
-    Friend vs As ViewerSettings
-
-    Private ClientID As Integer
-    Private pjItems As List(Of PrintLetterJobItem)
-    Private WithEvents bwPrepPrinting As BackgroundWorker
-    Private WithEvents cppe As PrintEngine
-    Public WithEvents fStatus As frmStatus
-    Private bPrintPrepSuccess As Boolean
-    Private mMaxPrintJobItemCount As Integer
-
     Private Sub tsbRunBulkPrint_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles tsbRunBulkPrint.ItemClick
         RunBulkPrint()
     End Sub

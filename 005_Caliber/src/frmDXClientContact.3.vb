@@ -147,7 +147,7 @@ Partial Public Class frmDXClientContact
             bOrigSync = curClientContact.Sync
 
             ' Memberships are fetched only if none are loaded yet.
-            If curClientContact.MemberOf.Count = 0 Then curClientContact.LoadMembership()
+            If curClientContact.MemberOf.Count = 0 Then curClientContact.LoadMembership("")
 
             ' SetMembership checks groups, so the flag and disabled panel keep that work from
             ' counting as user edits.
@@ -199,7 +199,7 @@ Partial Public Class frmDXClientContact
 
         If bIsReadOnly Then
             btnSave.Visible = False
-            RecurseReadonlyControls(Me, btnCancel)
+            RecurseReadonlyControlsDX(Me, btnCancel)
         End If
 
         ' Loading ends here, so later checks and edits by the user are handled.
@@ -558,7 +558,7 @@ Partial Public Class frmDXClientContact
                         If curClientContact.RefID <> cont.ContactID Then
                             curClientContact.MemberOf.Clear()
                         Else
-                            curClientContact.LoadMembership()
+                            curClientContact.LoadMembership("")
                             If curClientContact.NameOption < lstPerson.Items.Count Then lstPerson.SelectedIndex = curClientContact.NameOption
                             LoadPhonesAndEmails(cont)
                         End If

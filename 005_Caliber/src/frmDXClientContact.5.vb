@@ -47,7 +47,7 @@ Partial Public Class frmDXClientContact
                 MsgBox("You have not selected an owner, item will not be saved.", MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
                 Exit Sub
             End If
-            curClientContact.RefType = ReferenceTypes.OWNER
+            curClientContact.RefType = ClientContact.ClientContactTypes.Owner
             curClientContact.RefID = CType(cboNames.SelectedItem, Contact).ContactID
             curClientContact.Name = cboNames.Text
 
@@ -74,7 +74,7 @@ Partial Public Class frmDXClientContact
             curClientContact.Company = txtCompany.Text
 
         ElseIf rOccupant.Checked Then
-            curClientContact.RefType = ReferenceTypes.OCCUPANT
+            curClientContact.RefType = ClientContact.ClientContactTypes.Occupant
             curClientContact.RefID = CType(cboNames.SelectedItem, Contact).ContactID
             curClientContact.Name = cboNames.Text
 
@@ -96,7 +96,7 @@ Partial Public Class frmDXClientContact
 
             curClientContact.Company = txtCompany.Text
         ElseIf rVendor.Checked Then
-            curClientContact.RefType = ReferenceTypes.VENDOR
+            curClientContact.RefType = ClientContact.ClientContactTypes.Vendor
             If cboCompanies.SelectedItem IsNot Nothing Then
                 curClientContact.RefID = CType(cboCompanies.SelectedItem, APClasses.Vendor).VendorID
                 curClientContact.Company = cboCompanies.Text
@@ -115,7 +115,7 @@ Partial Public Class frmDXClientContact
                 curClientContact.NameOption = 0
             End If
         Else
-            curClientContact.RefType = ReferenceTypes.MISCELLANEOUS
+            curClientContact.RefType = ClientContact.ClientContactTypes.Other
             curClientContact.RefID = 0
             curClientContact.Name = txtName.Text
             curClientContact.NameOption = 0

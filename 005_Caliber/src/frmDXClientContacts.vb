@@ -8,7 +8,6 @@ Imports CommonDB_Functions
 Imports Common_Library.Functions
 Imports Common_Library
 Imports DevExpress.Utils.Menu
-Imports Validation = Validation_Functions.ValidationFunctions
 Imports Encryption = Caliber_Certificate_Functions.CertFunctions
 Imports AlmeVo
 Imports CaliberData

@@ -33,7 +33,7 @@ Partial Public Class frmDXMainTreeView
         BarManager1.CloseMenus()
         ' The second argument is True only when the current client's main module is property
         ' management.
-        Dim new_group_form As New frmChangeGroupInfo(gCore.CurrentClient.ClientID, IIf(gCore.CurrentClient.MainModule = Enums.CaliberMainModules.PropertyManagement, True, False))
+        Dim new_group_form As New frmChangeGroupInfo(gCore.CurrentClient.ClientID, IIf(gCore.CurrentClient.MainModule = Enums.CaliberMainModules.PropertyManagement, True, False), 0)
         Dim sErrorMsg As String = ""
         ' The form starts blank because a new group has no existing values.
         new_group_form.LoadForm("", "", "", "", 0, 0)
@@ -47,7 +47,7 @@ Partial Public Class frmDXMainTreeView
         Dim sManagerName As String = ""
         Dim iCostCenterID As Integer = 0
         Dim iACHBankID As Integer = 0
-        Dim EA As New EmployeeAssignmentsToObject(AlmeVo.Enums.ObjectTypes.Group)
+        Dim EA As New EmployeeAssignmentsToObject(AlmeVo.Enums.ObjectTypes.Group, 0)
 
         If new_group_form.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             sGroupName = new_group_form.GroupName
@@ -122,7 +122,7 @@ Partial Public Class frmDXMainTreeView
                         ' The new group is made current because the account entry form is given no
                         ' group.
                         gCore.SetCurrentGroup(new_group)
-                        Dim frm_account_entry As New frmDXUnitAccountEntry(False, True)
+                        Dim frm_account_entry As New frmDXUnitAccountEntry(False, True, False)
                         frm_account_entry.ShowDialog()
                         If frm_account_entry IsNot Nothing Then
                             frm_account_entry.Dispose()
@@ -439,8 +439,8 @@ Partial Public Class frmDXMainTreeView
                             ' Uses And, not AndAlso, so both comparisons always run; a match needs
                             ' the same address and the same full name, so one address under two
                             ' names is kept twice.
-                            If myRecipients.Find(Function(x) (x.EmailAddress = recipient.EmailAddress) And (x.EmailFullName = recipient.EmailFullName)) Is Nothing Then
-                                'only add the recipient if no existing recipient has the same EmailAddress and EmailFullName.
+                            If myRecipients.Find(Function(x) (x.EmailString = recipient.EmailString) And (x.DisplayName = recipient.DisplayName)) Is Nothing Then
+                                'only add the recipient if no existing recipient has the same EmailString and DisplayName.
                                 myRecipients.Add(recipient)
                             End If
                         Next

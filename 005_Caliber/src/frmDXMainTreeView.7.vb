@@ -136,7 +136,7 @@ Partial Public Class frmDXMainTreeView
                                 ' general list keeps that entry, and the per-group copy is
                                 ' dropped. hv gives the lambda its own copy of the loop item, and
                                 ' each Find scans the whole list again.
-                                Dim f = RecipientList.Find(Function(x) x.ID = hv.ID)
+                                Dim f = RecipientList.Find(Function(x) x.RefID = hv.RefID)
                                 If f Is Nothing Then
                                     RecipientList.Add(tmpRecipient)
                                 End If

@@ -180,7 +180,7 @@ Partial Public Class frmDXMaintenanceViewer
 
                     Application.DoEvents()
 
-                    If Not Functions.PrintLabels(strTempFilename, lblSet, ErrMsg) Then
+                    If Not CaliberPrinting.WordFunctions.PrintLabels(strTempFilename, lblSet, ErrMsg) Then
                         MsgBox("Labels failed to print for the following reason:  " & ErrMsg, MsgBoxStyle.Exclamation, "Address Label Failure")
                     End If
 

@@ -352,7 +352,7 @@ Partial Public Class frmDXMaintenanceViewer
                                         'save all of the created action objects
                                         If aplhList.Count > 0 Then
                                             For Each aplh As ActionLinkBulkPrintHelper In aplhList
-                                                Dim succ As Boolean = aplh.Save()
+                                                aplh.Save()
                                             Next
                                         End If
 

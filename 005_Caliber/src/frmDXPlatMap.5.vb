@@ -242,6 +242,17 @@ Partial Public Class frmDXPlatMap
 
 #End Region
 
+	''' <summary>
+	''' A saved violation or maintenance item redraws the plat map with it.
+	''' </summary>
+	Private Sub OnViolationSaved(ByVal ar As ArrayList)
+		ViolationOrMaintenanceSaved()
+	End Sub
+
+	Private Sub OnMaintenanceSaved(ByVal ar As ArrayList)
+		ViolationOrMaintenanceSaved()
+	End Sub
+
 	Private Sub ViolationOrMaintenanceSaved()
 		LoggingService.MethodTimeLogger.Enter(GetType(frmDXPlatMap).GetMethod("ViolationOrMaintenanceSaved", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance, Nothing, New Type() {}, Nothing), "Dashboard Toolboxes.Plat Map", False)
 		Dim w As Stopwatch = Stopwatch.StartNew()

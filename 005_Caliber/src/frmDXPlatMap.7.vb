@@ -26,6 +26,8 @@ Partial Public Class frmDXPlatMap
     Public Enum Views
         Custom
         Normal
+        ' The compliance view of the plat map.
+        Compliance = 2
     End Enum
 
 #Region "Maps"

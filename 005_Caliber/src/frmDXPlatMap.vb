@@ -49,8 +49,8 @@ Partial Public Class frmDXPlatMap
     Public Sub New()
         MyBase.New()
         InitializeComponent()
-        AddHandler EventFactory.Factory.ViolationSaved, AddressOf EditViolationForm_ViolationSaved
-        AddHandler EventFactory.Factory.MaintenanceSaved, AddressOf EditMaintenanceForm_MaintenanceSaved
+        AddHandler EventFactory.Factory.ViolationSaved, AddressOf OnViolationSaved
+        AddHandler EventFactory.Factory.MaintenanceSaved, AddressOf OnMaintenanceSaved
     End Sub
 
     Public Sub LoadForm()

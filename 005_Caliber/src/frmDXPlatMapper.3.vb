@@ -244,7 +244,7 @@ Partial Public Class frmDXPlatMapper
                     sText = oThisCA.Name
                     pPoly = oThisCA.MappedArea.Poly
                 Case MappingTypes.SubGroups
-                    Dim oThisGroup As Group = DirectCast(curAR(iIndex), Group)
+                    Dim oThisGroup As Common_Objects.Group = DirectCast(curAR(iIndex), Common_Objects.Group)
 
                     bIsClickedEdit = False
                     If oThisGroup IsNot Nothing Then
@@ -475,7 +475,7 @@ Partial Public Class frmDXPlatMapper
                         End If
                     End If
                 Case MappingTypes.SubGroups
-                    Dim oSG As Group = DirectCast(gvMain.GetRow(gvMain.FocusedRowHandle), Group)
+                    Dim oSG As Common_Objects.Group = DirectCast(gvMain.GetRow(gvMain.FocusedRowHandle), Common_Objects.Group)
                     If oSG.MappedArea IsNot Nothing Then
                         If oSG.MappedArea.Poly IsNot Nothing Then
                             MsgBox("This sub-group is already mapped.  If you wish to remap this sub-group, you must first delete the previous mapping, and then try again.", MsgBoxStyle.Exclamation, "Mapping Error")

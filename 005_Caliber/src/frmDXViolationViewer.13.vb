@@ -108,7 +108,7 @@ Partial Public Class frmDXViolationViewer
                                     ' starts a link. Later ones only add their DocumentID to that
                                     ' link, so each violation gets one action and one link listing
                                     ' all of its documents.
-                                    Dim actionLink As ActionLinkBulkPrintHelper = actionLinks.Find(Function(item) item.ViolationID = lViol.ViolationID)
+                                    Dim actionLink As ActionLinkBulkPrintHelper = actionLinks.Find(Function(item) item.ItemID = lViol.ViolationID)
 
                                     If actionLink Is Nothing Then
                                         va.Action = "Sent '" & lDoc.Job.TemplateName & "' letter."

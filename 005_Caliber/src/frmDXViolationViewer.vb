@@ -51,7 +51,7 @@ Partial Public Class frmDXViolationViewer
     ''' <summary>
     ''' Light green used for alternate grid rows.
     ''' </summary>
-    Private cAltColor As Drawing.Color = Drawing.Color.FromArgb(235, 255, 237)
+    Private cAltColor As System.Drawing.Color = System.Drawing.Color.FromArgb(235, 255, 237)
     Private sortColumn As String = "ViolationDate"
     ''' <summary>
     ''' By default the grid sorts by ViolationDate, newest first.

@@ -88,7 +88,7 @@ Partial Public Class frmDelinquency
             If bReadOnly Then
                 ' Only the role check decides read-only mode. Nothing in this method turns
                 ' controls back to editable once they have been locked.
-                Functions.RecurseReadonlyControls(Me, btnCancel)
+                Functions.RecurseReadonlyControlsDX(Me, btnCancel)
             End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
@@ -199,7 +199,7 @@ Partial Public Class frmDelinquency
                 With New ArrayList()
                     ' This needs mCurDelinquency to be set. A null delinquency raises an error
                     ' that the inner Catch reports as a message.
-                    .Add(BuildParam(OleDb.OleDbType.Integer, mCurDelinquency.ClientID, "@ClientID", Data.ParameterDirection.Input, 0))
+                    .Add(BuildParam(OleDb.OleDbType.Integer, mCurDelinquency.ClientID, "@ClientID", System.Data.ParameterDirection.Input, 0))
                     Params = .ToArray(GetType(OleDb.OleDbParameter))
                 End With
                 Dim sError As String = ""
@@ -300,8 +300,8 @@ Partial Public Class frmDelinquency
                 Dim DS As New DataSet
                 Dim Params As System.Data.OleDb.OleDbParameter()
                 With New ArrayList()
-                    .Add(BuildParam(OleDb.OleDbType.Integer, mCurDelinquency.DelinquencyID, "@RefID", Data.ParameterDirection.Input, 0))
-                    .Add(BuildParam(OleDb.OleDbType.Integer, Enums.ObjectTypes.Delinquency, "@RefType", Data.ParameterDirection.Input, 0))
+                    .Add(BuildParam(OleDb.OleDbType.Integer, mCurDelinquency.DelinquencyID, "@RefID", System.Data.ParameterDirection.Input, 0))
+                    .Add(BuildParam(OleDb.OleDbType.Integer, Enums.ObjectTypes.Delinquency, "@RefType", System.Data.ParameterDirection.Input, 0))
                     Params = .ToArray(GetType(OleDb.OleDbParameter))
                 End With
                 Dim sError As String = ""
@@ -321,8 +321,8 @@ Partial Public Class frmDelinquency
                 ' New parameter objects are built for the second call because an OleDbParameter
                 ' that already belongs to one parameter collection cannot be added to another.
                 With New ArrayList()
-                    .Add(BuildParam(OleDb.OleDbType.Integer, mCurDelinquency.DelinquencyID, "@RefID", Data.ParameterDirection.Input, 0))
-                    .Add(BuildParam(OleDb.OleDbType.Integer, Enums.ObjectTypes.Delinquency, "@RefType", Data.ParameterDirection.Input, 0))
+                    .Add(BuildParam(OleDb.OleDbType.Integer, mCurDelinquency.DelinquencyID, "@RefID", System.Data.ParameterDirection.Input, 0))
+                    .Add(BuildParam(OleDb.OleDbType.Integer, Enums.ObjectTypes.Delinquency, "@RefType", System.Data.ParameterDirection.Input, 0))
                     Params = .ToArray(GetType(OleDb.OleDbParameter))
                 End With
                 ' This reuses the same DataSet under a new table name. If this call fails, the

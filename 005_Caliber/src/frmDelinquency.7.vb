@@ -8,8 +8,6 @@ Imports CommonClasses
 Partial Public Class frmDelinquency
     Inherits DevExpress.XtraEditors.XtraForm
 
-    Public Property UnitAccountID As Integer
-
     Private Sub btnSendStatement_Click(sender As Object, e As EventArgs) Handles btnSendStatement.Click
         LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "Toolboxes.Delinquency Viewer.Delinquency", New Object() {sender, e}, False)
         Dim _stopwatch As Stopwatch = Stopwatch.StartNew()
@@ -40,7 +38,7 @@ Partial Public Class frmDelinquency
             End If
 
             Dim _errorMessage = ""
-            Dim statements As New CommonClasses.Statements
+            Dim statements As New Statements
             Dim output As String = ""
             If [continue] Then
                 ' The reprint log is written only if the statement is rebuilt. Output is opened
@@ -137,7 +135,7 @@ Partial Public Class frmDelinquency
                 Dim DelinquencyAccountIDs As New ArrayList    'Holds the account ids that are being processed.
                 DelinquencyAccountIDs.Add(TAcctID)
 
-                Dim FrmStatOptions As New frmStatementOption
+                Dim FrmStatOptions As New frmStatementOptionsThirdParty
                 ' The dialog result is not read; processing continues however the dialog closes.
                 FrmStatOptions.ShowDialog()
 
@@ -192,7 +190,7 @@ Partial Public Class frmDelinquency
                                                 xNullFunctions.sNull(row("u_State"), 0, True) & " " & xNullFunctions.sNull(row("u_ZipCode"), 0, True)
 
                         With statements
-                            If .PrintIndividualStatement(curClient.Code, DefaultStatementBeginDate, DefaultStatementRunDate, DefaultStatementDueDate, 0, curClient.ClientID, mCurDelinquency.UnitAccountID, 0, IncludeCoupon, TotalStatements, LateFee, LateFeePercentage, DelinquencyIDs, 47, output, StatementList, True, PrintStatements, DelinquencyAccountIDs, PrintedStatement, EmailedStatement, False, xNullFunctions.iNull(row("ContactID"), 0, True), StatementNote, True, _errorMessage, mCurDelinquency.OverrideMailMatrix, False, 0, 0, False, memPrintStatement, memEmailStatement, "", tenantAddress, UnitAddress, statement, True, ReturnedDocument:=ds, RestrictPrint:=False, PrintMultiple:=False, SavedPDFManifest:="") = False Then
+                            If .PrintIndividualStatement(curClient.Code, DefaultStatementBeginDate, DefaultStatementRunDate, DefaultStatementDueDate, 0, curClient.ClientID, mCurDelinquency.UnitAccountID, 0, IncludeCoupon, TotalStatements, LateFee, LateFeePercentage, DelinquencyIDs, 47, output, StatementList, True, PrintStatements, DelinquencyAccountIDs, PrintedStatement, EmailedStatement, False, xNullFunctions.iNull(row("ContactID"), 0, True), StatementNote, True, _errorMessage, mCurDelinquency.OverrideMailMatrix, False, 0, 0, False, memPrintStatement, memEmailStatement, "", tenantAddress, UnitAddress, statement, True, dsTacctLockboxCode:=ds) = False Then
                                 MsgBox(_errorMessage, MsgBoxStyle.Exclamation, gBrandName)
                                 Exit Sub
                             Else

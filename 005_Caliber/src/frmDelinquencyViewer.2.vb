@@ -141,4 +141,57 @@ Partial Public Class frmDelinquencyViewer
         End Try
     End Sub
 
+
+    ''' <summary>
+    ''' The auto-load menu item and the toolbar button mirror each other; the choice is saved in
+    ''' the viewer settings, and turning it on loads the viewer as an auto-load would.
+    ''' </summary>
+    Private Sub bbiAutoLoad_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles bbiAutoLoad.ItemClick, bbiAutoLoadTSB.ItemClick
+        If e.Item Is bbiAutoLoadTSB Then
+            ' The toolbar button is a plain button, so it flips the state itself.
+            bbiAutoLoad.Down = Not bbiAutoLoad.Down
+        End If
+        bbiAutoLoadTSB.Down = bbiAutoLoad.Down
+        vs.AutoLoad = bbiAutoLoad.Down
+        bbiExcludeHome.Enabled = vs.AutoLoad
+        vs.ExcludeHomeFromAutoLoad = bbiExcludeHome.Down
+        vs.Save()
+        If vs.AutoLoad And Not bSuppressLoad Then
+            LoadViewer(False, True)
+        End If
+    End Sub
+
+    Private Sub bbiExcludeHome_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles bbiExcludeHome.ItemClick
+        vs.ExcludeHomeFromAutoLoad = bbiExcludeHome.Down
+        vs.Save()
+    End Sub
+
+    ''' <summary>
+    ''' Marks the selected delinquencies (rows of the simple grid, or of the focused detail view of
+    ''' the grouped grid) deleted after the user confirms, then reloads the viewer.
+    ''' </summary>
+    Private Sub bbiDelete_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles bbiDelete.ItemClick
+        Dim gv As DevExpress.XtraGrid.Views.Grid.GridView
+        If dgSimple.Visible Then
+            gv = gvSimple
+        ElseIf dgComplex.FocusedView IsNot Nothing AndAlso dgComplex.FocusedView.ParentView IsNot Nothing Then
+            gv = CType(dgComplex.FocusedView, DevExpress.XtraGrid.Views.Grid.GridView)
+        Else
+            MsgBox("Select the delinquencies to delete.", MsgBoxStyle.Information, gBrandName)
+            Exit Sub
+        End If
+        Dim rows As Integer() = gv.GetSelectedRows()
+        If rows.Length = 0 Then Exit Sub
+        If MsgBox("Delete the " & rows.Length & " selected delinquenc" & If(rows.Length = 1, "y", "ies") & "?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, gBrandName) <> MsgBoxResult.Yes Then Exit Sub
+        For Each h As Integer In rows
+            Dim del As New Delinquency.Delinquency(gv.GetDataRow(h))
+            Dim erMsg As String = ""
+            del.IsDeleted = True
+            If Not del.Save(erMsg) Then
+                MsgBox(erMsg, MsgBoxStyle.Exclamation, gBrandName)
+                Exit For
+            End If
+        Next
+        LoadViewer(False, False)
+    End Sub
 End Class

@@ -26,7 +26,7 @@ Partial Public Class frmDepositEntry
 
     Private Sub RemovePendingDepositForSelectedRow()
         Using LoggingService.MethodTimeLogger.RegisterMethod(Reflection.MethodBase.GetCurrentMethod(), "Accounting.Deposit Entry", False)
-            Dim stopwatch = Stopwatch.StartNew
+            Dim stopwatch = System.Diagnostics.Stopwatch.StartNew
             Try
                 ' Only the first selected row is used. At least one row must be selected, or
                 ' GetSelectedRows(0) throws.
@@ -49,7 +49,7 @@ Partial Public Class frmDepositEntry
     ''' </summary>
     Private Function GetPaymentApplicationsForSelectedRow() As List(Of PendingDepositsCollection.PendingDeposit.PaymentApplication)
         Using LoggingService.MethodTimeLogger.RegisterMethod(Reflection.MethodBase.GetCurrentMethod(), "Accounting.Deposit Entry", False)
-            Dim stopwatch = Stopwatch.StartNew
+            Dim stopwatch = System.Diagnostics.Stopwatch.StartNew
             Try
                 Dim depositGuid As Guid = gNull(CType(gvBatch.GetRow(gvBatch.GetSelectedRows(0)), DataRowView).Row("GUID"))
 
@@ -76,7 +76,7 @@ Partial Public Class frmDepositEntry
     ''' </summary>
     Private Sub SetPaymentApplicationsForSelectedRow(ByRef pas As List(Of PendingDepositsCollection.PendingDeposit.PaymentApplication))
         Using LoggingService.MethodTimeLogger.RegisterMethod(Reflection.MethodBase.GetCurrentMethod(), "Accounting.Deposit Entry", False, pas)
-            Dim stopwatch = Stopwatch.StartNew
+            Dim stopwatch = System.Diagnostics.Stopwatch.StartNew
             Try
                 Dim depositGuid As Guid = gNull(CType(gvBatch.GetRow(gvBatch.GetSelectedRows(0)), DataRowView).Row("GUID"))
 
@@ -104,7 +104,7 @@ Partial Public Class frmDepositEntry
     ''' </summary>
     Private Sub bwPostBatch_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bwPostBatch.DoWork
         Using LoggingService.MethodTimeLogger.RegisterComplexMethod(Reflection.MethodBase.GetCurrentMethod(), "Accounting.Deposit Entry.Post", , sender, e)
-            Dim stopwatch = Stopwatch.StartNew
+            Dim stopwatch = System.Diagnostics.Stopwatch.StartNew
             Try
                 PostBatch()
             Catch ex As Exception
@@ -119,7 +119,7 @@ Partial Public Class frmDepositEntry
 
     Private Sub bwPostBatch_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwPostBatch.RunWorkerCompleted
         Using LoggingService.MethodTimeLogger.RegisterMethod(Reflection.MethodBase.GetCurrentMethod(), "Accounting.Deposit Entry", , sender, e)
-            Dim stopwatch = Stopwatch.StartNew
+            Dim stopwatch = System.Diagnostics.Stopwatch.StartNew
             Try
                 ' This runs whether PostBatch finished or threw, so the status form is closed in
                 ' both cases.
@@ -140,7 +140,7 @@ Partial Public Class frmDepositEntry
 #Region "Controls events"
     Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
         Using LoggingService.MethodTimeLogger.RegisterMethod(Reflection.MethodBase.GetCurrentMethod(), "Accounting.Deposit Entry", , sender, e)
-            Dim stopwatch = Stopwatch.StartNew
+            Dim stopwatch = System.Diagnostics.Stopwatch.StartNew
             Try
                 ' Only ask about saving when the grid holds rows. An empty batch closes at once.
                 If gvBatch.RowCount > 0 Then
@@ -194,7 +194,7 @@ Partial Public Class frmDepositEntry
     ''' </summary>
     Public Sub LoadViewSettings()
         Using LoggingService.MethodTimeLogger.RegisterMethod(Reflection.MethodBase.GetCurrentMethod(), "Accounting.Deposit Entry")
-            Dim stopwatch = Stopwatch.StartNew
+            Dim stopwatch = System.Diagnostics.Stopwatch.StartNew
             Try
                 If gvBatch IsNot Nothing Then
                     Dim sPathName As String = ""
@@ -234,7 +234,7 @@ Partial Public Class frmDepositEntry
     ''' </summary>
     Public Sub SaveViewSettings()
         Using LoggingService.MethodTimeLogger.RegisterMethod(Reflection.MethodBase.GetCurrentMethod(), "Accounting.Deposit Entry")
-            Dim stopwatch = Stopwatch.StartNew
+            Dim stopwatch = System.Diagnostics.Stopwatch.StartNew
             Try
                 If gvBatch IsNot Nothing Then
                     Dim sPathName As String = ""
@@ -270,7 +270,7 @@ Partial Public Class frmDepositEntry
 
     Private Sub GetViewName(ByRef sPathName As String, ByRef sFileName As String, ByVal sExtraViewSettingString As String)
         Using LoggingService.MethodTimeLogger.RegisterMethod(Reflection.MethodBase.GetCurrentMethod(), "Accounting.Deposit Entry", False, sPathName, sFileName, sExtraViewSettingString)
-            Dim stopwatch = Stopwatch.StartNew
+            Dim stopwatch = System.Diagnostics.Stopwatch.StartNew
             Try
                 ' The folder path ends in a backslash, so callers join it to the file name with no
                 ' separator. It sits under the user's roaming AppData, so each Windows user keeps
@@ -297,7 +297,7 @@ Partial Public Class frmDepositEntry
 
     Private Sub GetParent(ByRef oPrnt As Object)
         Using LoggingService.MethodTimeLogger.RegisterMethod(Reflection.MethodBase.GetCurrentMethod(), "Accounting.Deposit Entry", False, oPrnt)
-            Dim stopwatch = Stopwatch.StartNew
+            Dim stopwatch = System.Diagnostics.Stopwatch.StartNew
             Try
                 If oPrnt Is Nothing Then
                     oPrnt = Parent
@@ -318,7 +318,7 @@ Partial Public Class frmDepositEntry
 
     Private Sub gvBatch_ColumnPositionChanged(sender As Object, e As EventArgs) Handles gvBatch.ColumnPositionChanged
         Using LoggingService.MethodTimeLogger.RegisterMethod(Reflection.MethodBase.GetCurrentMethod(), "Accounting.Deposit Entry", False, sender, e)
-            Dim stopwatch = Stopwatch.StartNew
+            Dim stopwatch = System.Diagnostics.Stopwatch.StartNew
             Try
                 ' No layout is saved while bIsLoading is set, so column moves made while loading
                 ' are not written back to the file.
@@ -341,7 +341,7 @@ Partial Public Class frmDepositEntry
 
     Private Sub uSGL_Load(sender As Object, e As EventArgs) Handles uSGL.Load
         Using LoggingService.MethodTimeLogger.RegisterMethod(Reflection.MethodBase.GetCurrentMethod(), "Accounting.Deposit Entry", False, sender, e)
-            Dim stopwatch = Stopwatch.StartNew
+            Dim stopwatch = System.Diagnostics.Stopwatch.StartNew
             Try
 
             Catch ex As Exception
@@ -360,7 +360,7 @@ Partial Public Class frmDepositEntry
     ''' </summary>
     Private Sub ClearFormForClient()
         Using LoggingService.MethodTimeLogger.RegisterMethod(Reflection.MethodBase.GetCurrentMethod(), "Accounting.Deposit Entry", False)
-            Dim stopwatch = Stopwatch.StartNew
+            Dim stopwatch = System.Diagnostics.Stopwatch.StartNew
             Try
                 SelectedGLAccount = Nothing
                 SelectedOwner = Nothing
@@ -385,7 +385,7 @@ Partial Public Class frmDepositEntry
     ''' </summary>
     Private Sub uSGL_ClientChanged() Handles uSGL.ClientChanged, uSO.ClientChanged
         Using LoggingService.MethodTimeLogger.RegisterMethod(Reflection.MethodBase.GetCurrentMethod(), "Accounting.Deposit Entry", False)
-            Dim stopwatch = Stopwatch.StartNew
+            Dim stopwatch = System.Diagnostics.Stopwatch.StartNew
             Try
                 ClearFormForClient()
             Catch ex As Exception

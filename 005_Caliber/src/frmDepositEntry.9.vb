@@ -343,8 +343,8 @@ Partial Public Class frmDepositEntry
         LoggingService.MethodTimeLogger.Enter(MethodInfo.GetCurrentMethod(), "Accounting.Deposit Entry", New Object() {depositGuid}, False)
         Dim sTimer = Stopwatch.StartNew()
         Try
-            Dim pd As PendingDeposit
-            For Each pdItem As PendingDeposit In pendingDeposits.PendingDeposits
+            Dim pd As PendingDepositsCollection.PendingDeposit
+            For Each pdItem As PendingDepositsCollection.PendingDeposit In pendingDeposits.PendingDeposits
                 If pdItem.GUID = depositGuid Then
                     pd = pdItem
                     Exit For
@@ -370,9 +370,9 @@ Partial Public Class frmDepositEntry
         Try
             Dim rowGuid As Guid = gNull(CType(gvBatch.GetRow(gvBatch.GetSelectedRows(0)), System.Data.DataRowView).Row("GUID"), , True)
 
-            Dim pd As PendingDeposit
+            Dim pd As PendingDepositsCollection.PendingDeposit
 
-            For Each pdItem As PendingDeposit In pendingDeposits.PendingDeposits
+            For Each pdItem As PendingDepositsCollection.PendingDeposit In pendingDeposits.PendingDeposits
                 If pdItem.GUID = rowGuid Then
                     pd = pdItem
                     Exit For

@@ -1,5 +1,4 @@
 Imports Caliber.Base
-Imports Common_Objects.Functions
 Imports System.Reflection
 Imports AlmeVo
 

@@ -119,7 +119,7 @@ Public Class frmELMENIASettings
             Try
                 Dim partner = Common_Objects.CommonFunctions.GetIntegrationPartner(_integrationPartnerID)
                 Dim client As TaskAgent.TaskAgentClient = New TaskAgent.TaskAgentClient(partner.BaseUrl, partner.Token)
-                Dim MgmtCoSetting As Caliber.Base.Models.MgmtCoSetting = Common_Objects.CommonFunctions.GetMgmtCoSetting(Globals.DT)
+                Dim MgmtCoSetting As Telmevia.Base.Models.MgmtCoSetting = Common_Objects.CommonFunctions.GetMgmtCoSetting(Globals.DT)
                 Dim credential As TaskAgent.Models.ThirdPartyCredential = New TaskAgent.Models.ThirdPartyCredential With {
                     .ThirdPartyCredentialId = Me.CredentialID,
                     .CustomerId = MgmtCoSetting.CustomerId,
@@ -230,7 +230,7 @@ Public Class frmELMENIASettings
                 usernameParameter.ParamValue = username
                 ' The password parameter holds ENCRYPT64 output, while the username parameter
                 ' holds plain text.
-                passwordParameter.ParamValue = Functions.ENCRYPT64(password)
+                passwordParameter.ParamValue = SharedObjects.Functions.ENCRYPT64(password)
 
                 '   Save
                 Dim errorMessage As String = ""

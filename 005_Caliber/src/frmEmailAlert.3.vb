@@ -224,13 +224,13 @@ Partial Public Class frmEmailAlert
       arFail = New ArrayList
 
       If sentList IsNot Nothing AndAlso sentList.Count > 0 Then
-        For Each c As EmailAlertHelper In sentList
+        For Each c As EmailLibrary.Classes.EmailAlertHelper In sentList
           arSuccess.Add(c.Email)
         Next
       End If
 
       If notSentList IsNot Nothing AndAlso notSentList.Count > 0 Then
-        For Each c As EmailAlertHelper In notSentList
+        For Each c As EmailLibrary.Classes.EmailAlertHelper In notSentList
           arFail.Add(c.Email)
         Next
       End If

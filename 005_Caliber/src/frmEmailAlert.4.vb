@@ -106,7 +106,7 @@ Partial Public Class frmEmailAlert
                                 End Try
 
                                 'Saves the one note which will be copied for the remaining recipients
-                                If Not n.Save(erMsg, Enums.NoteVersionTypes.Current) Then
+                                If Not n.Save(erMsg) Then
                                     rv = False
                                     GoTo done
                                 Else
@@ -323,7 +323,7 @@ done:
                         For i As Integer = 0 To emails.Length - 1
                             ' Blank pieces are skipped. An address already in the list is not
                             ' added again, so the first row holding it keeps its name and client.
-                            If emails(i).Trim <> "" And mSendList.Find(Function(EmailAddress As EmailLibrary.Classes.EmailAlertHelper) EmailAddress.EmailAddress = emails(i).Trim) Is Nothing Then
+                            If emails(i).Trim <> "" And mSendList.Find(Function(EmailAddress As EmailLibrary.Classes.EmailAlertHelper) EmailAddress.Email = emails(i).Trim) Is Nothing Then
                                 Dim eah As New EmailLibrary.Classes.EmailAlertHelper(Row.Cells(colName.Index).Value, emails(i).Trim, Nothing, String.Empty, String.Empty)
                                 If xNullFunctions.sNull(Row.Cells(colType.Index).Value, 0, True) = "Contact" Or xNullFunctions.sNull(Row.Cells(colType.Index).Value = "Client Contact", 0, True) Then
                                     eah.ClientName = xNullFunctions.sNull(Row.Cells(colClient.Index).Value, 0, True)
@@ -340,7 +340,7 @@ done:
                 ' grid keeps the grid's name rather than "N/A".
                 If txtOtherRecipients.Text <> "" Then
                     For l As Integer = 0 To xOtherRecipientsList.Length - 1
-                        If xOtherRecipientsList(l).Trim <> "" And mSendList.Find(Function(EmailAddress As EmailLibrary.Classes.EmailAlertHelper) EmailAddress.EmailAddress = xOtherRecipientsList(l).Trim) Is Nothing Then
+                        If xOtherRecipientsList(l).Trim <> "" And mSendList.Find(Function(EmailAddress As EmailLibrary.Classes.EmailAlertHelper) EmailAddress.Email = xOtherRecipientsList(l).Trim) Is Nothing Then
                             mSendList.Add(New EmailLibrary.Classes.EmailAlertHelper("N/A", xOtherRecipientsList(l).Trim, Nothing, String.Empty, String.Empty))
                         End If
                     Next
@@ -419,9 +419,9 @@ done:
         Try
             Dim rv As Boolean
             mSMTPServer = GetLocalSMTPServer()
-            mDisplayName = GetLocalEmailFromName()
-            mReplyToAddress = GetLocalEmailReplyToAddress()
-            txtFrom.Text = GetLocalEmailAddress()
+            mDisplayName = GetLocalEmailFromName(EmailFactory.Email.Setting.EmailSettingTypes.Alert)
+            mReplyToAddress = GetLocalEmailReplyToAddress(EmailFactory.Email.Setting.EmailSettingTypes.Alert)
+            txtFrom.Text = GetLocalEmailAddress(EmailFactory.Email.Setting.EmailSettingTypes.Alert)
 
             'Test for valid SMTP server entry
             If mSMTPServer = "" Then

@@ -383,7 +383,7 @@ Partial Public Class frmEmailAlert
                 sMsg = ""
                 ' The report is built from mSendList, so it reflects whatever that list holds when
                 ' this runs.
-                oRpt = New Reports.EmailAlertReport(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr), mSendList, 0, "Email Alert Results", AlmeVo.Enums.EmailReportTypes.EmailAlertResults)
+                oRpt = New Reports.EmailAlertReport(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr), mSendList, 0, "Email Alert Results", AlmeVo.Enums.EmailReportTypes.EmailAlert)
 
                 ' A False result shows sMsg but does not stop the method. The viewer still opens
                 ' when bDisplayReport is True.

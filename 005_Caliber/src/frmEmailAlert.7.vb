@@ -9,12 +9,6 @@ Imports System.Linq
 Partial Public Class frmEmailAlert
   Inherits DevExpress.XtraEditors.XtraForm
 
-  Private Delegate Function GetControlCheckedDelegate(ByVal ctrl As Control) As Boolean
-  Private Delegate Function GetTextBoxTextDelegate(ByVal txt As Control) As String
-  Private Delegate Function GetCBOSelectedIndexDelegate(ByVal cbo As ControlsLib.BMComboBox) As Integer
-  Private Delegate Sub SetBarStaticItemTextDelegate(ByVal bar As DevExpress.XtraBars.BarStaticItem, ByVal sCaption As String)
-  Private Delegate Function GetDGRowsDelegate(ByVal dg As DataGridView) As DataGridViewRowCollection
-
   ''' <summary>
   ''' Orders the Address column by street name, then direction, then house number, then unit. Other
   ''' columns are left to the grid's default comparison.

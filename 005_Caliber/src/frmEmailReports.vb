@@ -10,7 +10,7 @@ Imports SharedObjects
 Public Class frmEmailReports
 
 #Region "Class Variables"
-    Private mReportType As EmailReportTypes = Enums.EmailReportTypes.AlertResults
+    Private mReportType As EmailReportTypes = Enums.EmailReportTypes.EmailAlert
     Private mReportList As List(Of EmailAlertReportHelper) = Nothing
     Private ClientName As String = ""
 #End Region
@@ -83,7 +83,7 @@ Public Class frmEmailReports
             If er IsNot Nothing Then
                 Dim title As String = "Email Alert Results"
                 ' Any report type other than Statement keeps the alert title.
-                If Me.mReportType = Enums.EmailReportTypes.Statement Then
+                If Me.mReportType = Enums.EmailReportTypes.StatementEmails Then
                     title = "Statement Email Report"
                 End If
                 ReportGenUtility.Functions.ShowReportViewer(New Reports.BasicHTMLReport(New ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr), title, er.HTML), False)

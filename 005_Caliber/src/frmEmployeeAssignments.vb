@@ -17,7 +17,7 @@ Partial Public Class frmEmployeeAssignments
         mEmpAssign = empAssignment
 
         ' Propagating is offered only when a client is loaded and this dialog edits a client.
-        If Not SharedObjects.Globals.gCore.CurrentClient Is Nothing Then
+        If Not Globals.gCore.CurrentClient Is Nothing Then
             Me.btnPropagateTo.Visible = (mRefType = AlmeVo.Enums.ObjectTypes.vClient)
         Else
             Me.btnPropagateTo.Visible = False
@@ -46,7 +46,7 @@ Partial Public Class frmEmployeeAssignments
         cboManager.Items.Clear()
         sSQL = "EXEC LoadEmployees"
 
-        If Not SharedObjects.Globals.DT.SelectFill(sSQL, "Employees", ds, sErr) Then
+        If Not Globals.DT.SelectFill(sSQL, "Employees", ds, sErr) Then
             li = New Common_Objects.ListItem
             li.Text = "<none>"
             li.Value = 0
@@ -210,21 +210,21 @@ Partial Public Class frmEmployeeAssignments
         ' The client save, the cached manager fields and the group comparison below all read
         ' CurrentClient.EmployeeAssignments, not mEmpAssign directly. CurrentClient is
         ' dereferenced here without the Nothing check used in the constructor.
-        If Not SharedObjects.Globals.gCore.CurrentClient.EmployeeAssignments Is Nothing Then
+        If Not Globals.gCore.CurrentClient.EmployeeAssignments Is Nothing Then
 
-            SharedObjects.Globals.gCore.CurrentClient.EmployeeAssignments.Save(SharedObjects.Globals.gCore.CurrentClient.ClientID, sErr)
+            Globals.gCore.CurrentClient.EmployeeAssignments.Save(Globals.gCore.CurrentClient.ClientID, sErr)
 
             ' Keeps the client's cached manager ID and name in step with the assignment just
             ' saved.
-            SharedObjects.Globals.gCore.CurrentClient.ManagerID = SharedObjects.Globals.gCore.CurrentClient.EmployeeAssignments.Manager.EmployeeID
-            SharedObjects.Globals.gCore.CurrentClient.ManagerName = SharedObjects.Globals.gCore.CurrentClient.EmployeeAssignments.Manager.EmployeeName
+            Globals.gCore.CurrentClient.ManagerID = Globals.gCore.CurrentClient.EmployeeAssignments.Manager.EmployeeID
+            Globals.gCore.CurrentClient.ManagerName = Globals.gCore.CurrentClient.EmployeeAssignments.Manager.EmployeeName
 
             Dim bChangeGroups As Boolean = False
-            For Each gr As Common_Objects.Group In SharedObjects.Globals.gCore.CurrentClient.Groups
+            For Each gr As Common_Objects.Group In Globals.gCore.CurrentClient.Groups
                 ' Each group is fully loaded before its assignments are compared. This runs for
                 ' every group, even after a difference has been found.
                 gr.LoadFull(sErr)
-                Dim clientAssign As Common_Objects.EmployeeAssignmentsToObject = SharedObjects.Globals.gCore.CurrentClient.EmployeeAssignments
+                Dim clientAssign As Common_Objects.EmployeeAssignmentsToObject = Globals.gCore.CurrentClient.EmployeeAssignments
                 Dim groupAssign As Common_Objects.EmployeeAssignmentsToObject = gr.EmployeeAssignments
                 ' A group counts as differing only when one of its roles holds a non-zero employee
                 ' that differs from the client's. VB's And binds tighter than Or, so each role's
@@ -247,10 +247,10 @@ Partial Public Class frmEmployeeAssignments
                 ' roles the client leaves at 0. The prompt is shown only when at least one group
                 ' differs.
                 If MsgBox("Would you like to propagate the assignment changes to all child groups?  Choosing YES will change all child Group assignments to match those of the Client, choosing NO will leave the child Group assignments as they currently are.", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Confirm") = MsgBoxResult.Yes Then
-                    For Each gr As Common_Objects.Group In SharedObjects.Globals.gCore.CurrentClient.Groups
+                    For Each gr As Common_Objects.Group In Globals.gCore.CurrentClient.Groups
                         ' Copy is given vGroup and the group's ID, so each group's assignment
                         ' object is bound to that group before it is saved.
-                        gr.EmployeeAssignments = SharedObjects.Globals.gCore.CurrentClient.EmployeeAssignments.Copy(AlmeVo.Enums.ObjectTypes.vGroup, gr.ID)
+                        gr.EmployeeAssignments = Globals.gCore.CurrentClient.EmployeeAssignments.Copy(AlmeVo.Enums.ObjectTypes.vGroup, gr.ID)
                         gr.EmployeeAssignments.Save(gr.ID, sErr)
                         ' Keeps the group's cached manager ID and name in step with the copied
                         ' assignment.
@@ -383,7 +383,7 @@ Partial Public Class frmEmployeeAssignments
         If EmployeeID > 0 Then
             Dim sSql As String = "SELECT * FROM Employees WHERE EmployeeID = " & xNullFunctions.iNull(EmployeeID, 1, True)
 
-            If SharedObjects.Globals.DT.SelectFill(sSql, "E", ds, sErr) Then
+            If Globals.DT.SelectFill(sSql, "E", ds, sErr) Then
                 ' Only the first matching row is read.
                 For Each r As DataRow In ds.Tables("E").Rows
                     ' these fields are not Client specific - they belong to the Employee Table so cannot be modified at the Client level.  Returning the information for reference purposes only.
@@ -450,7 +450,7 @@ Partial Public Class frmEmployeeAssignments
 
         ' This only changes the combo selections, and nothing is stored until Save. A client value
         ' that has no matching item in a combo leaves that combo's current selection unchanged.
-        If Not SharedObjects.Globals.gCore.CurrentClient.EmployeeAssignments Is Nothing Then
+        If Not Globals.gCore.CurrentClient.EmployeeAssignments Is Nothing Then
             Dim iMgr As Integer
             Dim iMgrAsst As Integer
             Dim iARC As Integer
@@ -459,7 +459,7 @@ Partial Public Class frmEmployeeAssignments
             Dim iArch As Integer
             Dim iInsp As Integer
 
-            With SharedObjects.Globals.gCore.CurrentClient.EmployeeAssignments
+            With Globals.gCore.CurrentClient.EmployeeAssignments
                 iMgr = .Manager.EmployeeID
                 iMgrAsst = .ManagerAssistant.EmployeeID
                 iARC = .ARContact.EmployeeID

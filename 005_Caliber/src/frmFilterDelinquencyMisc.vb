@@ -41,12 +41,12 @@ Partial Public Class frmFilterDelinquencyMisc
         Dim sSQL As String = ""
         sSQL = "EXEC LoadNotificationProcesses 1"
         ' On failure the combo keeps its previous items.
-        If Not Caliber.Resources.DT.SelectFill(sSQL, "DP", mDS, ErrorMsg) Then
+        If Not Globals.DT.SelectFill(sSQL, "DP", mDS, ErrorMsg) Then
             MsgBox(ErrorMsg, MsgBoxStyle.Exclamation, gBrandName)
             Return
         End If
         sSQL = "EXEC LoadAllDelinquencyStages"
-        If Not Caliber.Resources.DT.SelectFill(sSQL, "DS", mDS, ErrorMsg) Then
+        If Not Globals.DT.SelectFill(sSQL, "DS", mDS, ErrorMsg) Then
             MsgBox(ErrorMsg, MsgBoxStyle.Exclamation, gBrandName)
             Return
         End If

@@ -291,21 +291,21 @@ Public Class frmFilterMisc
     End Sub
     Private Sub frmFilterMisc_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles Me.Paint
         ' Modes not listed below paint with the violation gradient.
-        Dim t As ThemeTools.Functions.GradientTypes = Functions.GradientTypes.ViolationColorHorizontal
+        Dim t As ThemeTools.Functions.GradientTypes = ThemeTools.Functions.GradientTypes.ViolationColorHorizontal
 
         Select Case mMode
             Case Enums.PlatMapModes.IAQ
-                t = Functions.GradientTypes.LicenseColorHorizontal
+                t = ThemeTools.Functions.GradientTypes.LicenseColorHorizontal
             Case Enums.PlatMapModes.Violations
-                t = Functions.GradientTypes.ViolationColorHorizontal
+                t = ThemeTools.Functions.GradientTypes.ViolationColorHorizontal
             Case Enums.PlatMapModes.FullPlatMap
-                t = Functions.GradientTypes.MiscColorHorizontal
+                t = ThemeTools.Functions.GradientTypes.MiscColorHorizontal
             Case Enums.PlatMapModes.MaintenanceItems
-                t = Functions.GradientTypes.ProblemColorHorizontal
+                t = ThemeTools.Functions.GradientTypes.ProblemColorHorizontal
         End Select
 
 
-        Functions.PaintGradient(Me.ClientRectangle, e, t)
+        ThemeTools.Functions.PaintGradient(Me.ClientRectangle, e, t)
     End Sub
     Private Sub frmFilterMisc_Resize(sender As Object, e As EventArgs) Handles Me.Resize
         ' Combos keep a fixed 29 px margin, so a 186 px wide panel gives 157 px combos.

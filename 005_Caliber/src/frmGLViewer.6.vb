@@ -132,7 +132,7 @@ Partial Public Class frmGLViewer
                                     Try
                                         Dim integrationPartner = GetBankIntegrationPartner(GetBankIdForDebitArAccount(DebitAccountID))
                                         Dim bankingIntegrationApi = BankIntegration.BankIntegrationFactory.GetIntegratedBank(integrationPartner)
-                                        For Each transactionId In aPArray
+                                        For Each transactionId As Integer In aPArray
                                             ' Items with no lockbox record for the posting date
                                             ' are skipped. The list can be shorter than aPArray or
                                             ' empty, and an empty list is still returned.
@@ -272,11 +272,11 @@ Partial Public Class frmGLViewer
                                     Try
                                         ' CStr formats the date with the current culture, so the
                                         ' text sent depends on the machine's regional settings.
-                                        Dim elmeniaCheckImage As CheckImage = elmenia.GetCheck(AccountNumber, TransactionAmount, CStr(PostedDate), CheckNumber, TraceNumber)
+                                        Dim elmeniaCheckImage As Integrations.Banking.CheckImage = elmenia.GetCheck(AccountNumber, TransactionAmount, CStr(PostedDate), CheckNumber, TraceNumber)
                                         ' A result without a front image is treated the same as no
                                         ' image.
                                         If elmeniaCheckImage IsNot Nothing AndAlso elmeniaCheckImage.FrontOfCheck IsNot Nothing Then
-                                            Dim checksList = New List(Of CheckImage)
+                                            Dim checksList = New List(Of Integrations.Banking.CheckImage)
                                             checksList.Add(elmeniaCheckImage)
                                             e.Result = checksList
                                         Else
@@ -364,7 +364,7 @@ Partial Public Class frmGLViewer
 
                                     ' The date is sent as a yyyy-MM-dd string. The association
                                     ' code is the lockbox code for this client and bank.
-                                    Dim checkImagesRequest As New CheckImagesRequest With {
+                                    Dim checkImagesRequest As New Caliber.BankingIntegration.Models.CheckImagesRequest With {
                                         .CheckNumber = paymentinfo(1),
                                         .Date = _date.ToString("yyyy-MM-dd"),
                                         .RoutingNumber = glAccount.Bank.CheckRoutingNumber,
@@ -383,8 +383,8 @@ Partial Public Class frmGLViewer
                                     ' .Result blocks this worker until it finishes. Failures
                                     ' surface as an AggregateException, which the Catch below
                                     ' turns into the generic message.
-                                    Dim response As CheckImagesResponse = Task.Run(Async Function() Await BankingIntegration.CheckImages.GetFromPartner(checkImagesRequest)).Result
-                                    Dim checksList = New List(Of CheckImage)
+                                    Dim response As Caliber.BankingIntegration.Models.CheckImagesResponse = Task.Run(Async Function() Await Caliber.BankingIntegration.BankIntegration.GetApCheckImageAsync(bankProvider, checkImagesRequest)).Result
+                                    Dim checksList = New List(Of Integrations.Banking.CheckImage)
                                     ' A Nothing response ends silently, with no message and no
                                     ' result.
                                     If response IsNot Nothing Then
@@ -392,9 +392,9 @@ Partial Public Class frmGLViewer
                                         ' FileType is treated as raw image bytes for
                                         ' ConvertToBitmap.
                                         If response.FileType <> "PDF" Then
-                                            checksList.Add(New CheckImage() With {
-                                             .FrontOfCheck = CheckImage.ConvertToBitmap(response.FrontImage),
-                                             .BackOfCheck = CheckImage.ConvertToBitmap(response.BackImage)
+                                            checksList.Add(New Integrations.Banking.CheckImage() With {
+                                             .FrontOfCheck = Integrations.Banking.CheckImage.ConvertToBitmap(response.FrontImage),
+                                             .BackOfCheck = Integrations.Banking.CheckImage.ConvertToBitmap(response.BackImage)
                                             })
                                             e.Result = checksList
                                         Else

@@ -85,7 +85,7 @@ Partial Public Class frmGLViewer
                 For Each docID In documentIDs
                     ' If this lookup returns Nothing, building the request throws, and the general
                     ' handler below shows the error and ends the batch.
-                    Dim lockRecord As Banking.LockboxRecord = CommonFunctions.GetLockboxRecordByExternalID(docID, postingDate, DT)
+                    Dim lockRecord As Common_Objects.LockboxRecord = CommonFunctions.GetLockboxRecordByExternalID(docID, postingDate, DT)
                     Dim request As New PaymentImagesRequest With {
                             .CheckNumber = lockRecord.RefNumber,
                             .Date = lockRecord.PostingDate,
@@ -115,7 +115,7 @@ Partial Public Class frmGLViewer
                     ' The blocking .Result wraps any failure from GetCheckImages in an
                     ' AggregateException, which the first handler below unwraps to show the inner
                     ' message.
-                    Dim result As CheckImagesResponse = Task.Run(Function() bankAccountProvider.GetCheckImages(request)).Result
+                    Dim result As CheckImagesResponse = Task.Run(Function() bankAccountProvider.GetPaymentImages(request)).Result
                     ' A Nothing response for any one document ends the whole batch, so later
                     ' document IDs are not requested and only the images gathered so far are
                     ' returned.
@@ -306,6 +306,11 @@ Partial Public Class frmGLViewer
     ''' pass InvokeRequired is False, so Close runs there. Invoke waits until the close has
     ''' finished.
     ''' </summary>
+    ''' <summary>
+    ''' StatusForm_THREADSAFE passes itself to the status form's Invoke through this.
+    ''' </summary>
+    Private Delegate Sub DEL_Close()
+
     Private Sub StatusForm_THREADSAFE()
         MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "GL.GL Viewer", False)
         Dim sw As New Stopwatch()
@@ -410,21 +415,6 @@ Partial Public Class frmGLViewer
         End Try
     End Sub
 
-
-    Private Sub ToolStripButton7_Click(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles bbiToolStripButton7.ItemClick
-        MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "GL.GL Viewer", New Object() {sender, e}, False)
-        Dim sw As New Stopwatch()
-        sw.Start()
-        Try
-
-        Catch ex As Exception
-            MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
-            Throw
-        Finally
-            sw.Stop()
-            MethodTimeLogger.Log(MethodBase.GetCurrentMethod(), sw.ElapsedMilliseconds, "GL.GL Viewer")
-        End Try
-    End Sub
 
     Private Sub frmGLViewer_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "GL.GL Viewer", New Object() {sender, e}, False)

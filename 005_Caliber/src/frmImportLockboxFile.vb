@@ -30,7 +30,7 @@ Public Class frmImportLockboxFile
     ''' </summary>
     Private _previewDlgResponse As DialogResult
 
-    Private _scheduledJob As Models.ScheduledJob
+    Private _scheduledJob As TaskAgent.Models.ScheduledJob
     Private _taskAgentClient As TaskAgentClient
     Private _settings As ImportLockboxSettings
 
@@ -468,7 +468,7 @@ Public Class frmImportLockboxFile
                     AndAlso SplashScreenManager.Default.IsSplashFormVisible Then
                 ' UserState carries the caption string passed to ReportPreviewProgress.
                 SplashScreenManager.Default.SetWaitFormCaption(CType(e.UserState, String))
-                SplashScreenManager.Default.SendCommand(frmProgressDialog.SplashScreenCommand.SetProgress, e.ProgressPercentage)
+                SplashScreenManager.Default.SendCommand(ReportGenUtility.frmProgressDialog.SplashScreenCommand.SetProgress, e.ProgressPercentage)
             End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
@@ -484,7 +484,7 @@ Public Class frmImportLockboxFile
 
         Dim qosStopwatch As Stopwatch = Stopwatch.StartNew
         Try
-            SplashScreenManager.ShowForm(Me, GetType(frmProgressDialog), True, True, False)
+            SplashScreenManager.ShowForm(Me, GetType(ReportGenUtility.frmProgressDialog), True, True, False)
             SplashScreenManager.Default.SetWaitFormCaption("Loading lockbox preview...")
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)

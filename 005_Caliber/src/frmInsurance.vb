@@ -274,7 +274,7 @@ Public Class frmInsurance
         LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "Client Dashboard.Insurance", New Object() {sender, e}, False)
         Dim methodSw As Stopwatch = Stopwatch.StartNew()
         Try
-            Dim frm As New frmInsuranceInfo(AlmeVo.Enums.ObjectTypes.Client)
+            Dim frm As New AP___Vendor_Management.frmInsuranceInfo(AlmeVo.Enums.ObjectTypes.Client)
             Dim s As String = ""
             If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
                 With frm.Insurance
@@ -313,7 +313,7 @@ Public Class frmInsurance
 
                 ' MultiSelect is off, so at most one row is selected and Item(0) is that row.
                 Dim InsuranceInfo As Common_Objects.Insurance = DirectCast(dgMain.SelectedRows.Item(0).Tag, Common_Objects.Insurance)
-                Dim frm As New frmInsuranceInfo(InsuranceInfo, False)
+                Dim frm As New AP___Vendor_Management.frmInsuranceInfo(InsuranceInfo, False)
                 Dim s As String = ""
                 If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
                     ' Save is called on the row's own Tag object. The grid is then rebuilt from
@@ -341,7 +341,7 @@ Public Class frmInsurance
             If dgMain.SelectedRows.Count > 0 Then
 
                 Dim InsuranceInfo As Common_Objects.Insurance = DirectCast(dgMain.SelectedRows.Item(0).Tag, Common_Objects.Insurance)
-                Dim frm As New frmInsuranceInfo(InsuranceInfo, True)
+                Dim frm As New AP___Vendor_Management.frmInsuranceInfo(InsuranceInfo, True)
                 frm.ShowDialog()
 
             End If
@@ -380,7 +380,7 @@ Public Class frmInsurance
             If dgMain.SelectedRows.Count > 0 AndAlso MsgBox("Are you sure you wish to delete this item?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, AlmeVo.Globals.gBrandName) = MsgBoxResult.Yes Then
                 Dim InsuranceInfo As Common_Objects.Insurance = DirectCast(dgMain.SelectedRows.Item(0).Tag, Common_Objects.Insurance)
                 Dim s As String = ""
-                With New frmInsuranceInfo(InsuranceInfo, False)
+                With New AP___Vendor_Management.frmInsuranceInfo(InsuranceInfo, False)
                     If Not InsuranceInfo.Delete(s) Then
                         MsgBox(s, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                     Else

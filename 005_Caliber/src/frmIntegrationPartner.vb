@@ -66,7 +66,7 @@ Public Class frmIntegrationPartner
 
             Dim taIntegrationPartner = Common_Objects.CommonFunctions.GetIntegrationPartner(_taskAgentPartnerID)
             Dim taClient = New Caliber.TaskAgent.TaskAgentClient(taIntegrationPartner.BaseUrl, taIntegrationPartner.Token)
-            Dim settings As Caliber.Base.Models.MgmtCoSetting = Common_Objects.CommonFunctions.GetMgmtCoSetting(DT)
+            Dim settings As Telmevia.Base.Models.MgmtCoSetting = Common_Objects.CommonFunctions.GetMgmtCoSetting(DT)
             ' Username and Password come straight from the boxes, even when they are blank.
             Dim credential = New Caliber.TaskAgent.Models.ThirdPartyCredential With
             {

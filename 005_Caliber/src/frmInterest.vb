@@ -1,5 +1,4 @@
 Imports System.Reflection
-Imports APClasses.Globals
 
 ''' <summary>
 ''' Lists the current client's interest processes and runs one: optional payment auto-application,
@@ -214,7 +213,7 @@ Public Class frmInterest
             If cpinfo Is Nothing Then Exit Sub
 
             ' Dictionary.Add throws if this client ID is already in ClientsRun.
-            CType(cpinfo.Results.ClientsRun, Dictionary(Of Integer, String)).Add(Globals.gCore.CurrentClient.ClientID, Globals.gCore.CurrentClient.Name)
+            cpinfo.Results.ClientsRun.Add(Globals.gCore.CurrentClient.ClientID, Globals.gCore.CurrentClient.Name)
 
             If cpinfo.RunAutoApp Then
                 ' The percentage is unused. Only the text in UserState reaches the loading form.

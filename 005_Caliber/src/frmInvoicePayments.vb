@@ -305,7 +305,7 @@ Public Class frmInvoicePayments
                         If PaymentItem.InvoiceAmount < 0 Then
                             sb.AppendLine("<td style='font-family:Arial; font-size:9pt; color:Black; vertical-align:top; text-align:right;" & IIf(ct Mod 2 = 1, " background-color:AliceBlue", "") & "'>" & FormatCurrency(PaymentItem.InvoiceAmount) & "</td>")
                         Else
-                            sb.AppendLine("<td style='font-family:Arial; font-size:9pt; color:Black; vertical-align:top; text-align:right;" & IIf(ct Mod 2 = 1, " background-color:AliceBlue", "") & "'>" & FormatCurrency(PaymentItem.Amount) & "</td>")
+                            sb.AppendLine("<td style='font-family:Arial; font-size:9pt; color:Black; vertical-align:top; text-align:right;" & IIf(ct Mod 2 = 1, " background-color:AliceBlue", "") & "'>" & FormatCurrency(PaymentItem.Amount(True)) & "</td>")
                         End If
                         sb.AppendLine("</tr>")
                     Next
@@ -453,7 +453,7 @@ Public Class frmInvoicePayments
                                 objPayment.PaymentGLAccountID1 = Account.AccountID1
                                 objPayment.PaymentCCID = Account.PaymentCCID
                                 objPayment.BatchID = intBatchID
-                                objPayment.Amount = PaymentItem.Amount
+                                objPayment.Amount = PaymentItem.Amount(True)
 
                                 objPayment.APBasis = Client.APBasis
                                 objPayment.ClientID = Client.ClientID

@@ -1,5 +1,4 @@
 Imports APApplicationLayer
-Imports APClasses
 Imports APFunctions
 Imports APVBCheckPrinting
 Imports DevExpress.Utils
@@ -453,7 +452,7 @@ Public Class frmInvoicePaymentsNewAP
                                     ' Each legacy payment is saved before its check is printed. It
                                     ' is saved again only when PrintCheck returns True.
                                     pj.Save(DT, ErrMsg)
-                                    For Each Inv As Invoice In pj.Invoices
+                                    For Each Inv As APClasses.Invoice In pj.Invoices
                                         ' Invoice numbers are joined with "; " and blank numbers
                                         ' are skipped. For example, 1001 and 1002 give "Invoice #
                                         ' 1001; 1002".

@@ -14,30 +14,6 @@ Imports DevExpress.XtraBars
 Partial Public Class frmInvoiceViewer
     Inherits DevExpress.XtraEditors.XtraUserControl
 
-#Region "Delegate"
-
-    'Control Thread Safe Delegates
-    Private Delegate Function [DEL_GetRadioButtonValue]([rdo] As RadioButton) As Boolean
-    ''' <summary>
-    ''' Each helper passes itself to Me.Invoke through these delegates. A signature must match its
-    ''' helper's parameters, because AddressOf binds to them and the Object array is passed to them
-    ''' in that order.
-    ''' </summary>
-    Private Delegate Function [DEL_GetCheckBoxValue]([chk] As CheckBox) As Boolean
-    Private Delegate Sub [DEL_SetCheckBoxValue](ByVal [chk] As CheckBox, ByVal [checked] As Boolean)
-    Private Delegate Sub [DEL_FocusControl]([ctl] As Control)
-    Private Delegate Sub [DEL_SetControlEnable]([ctl] As Control, Byval [bEnabled] as Boolean)
-    Private Delegate Function [DEL_GetControlEnable]([ctl] As Control) As Boolean
-    Private Delegate Sub [DEL_SetTextBoxReadOnly]([txt] As DJTextBox, Byval [bReadOnly] as Boolean)
-    Private Delegate Sub [DEL_SetDGReadOnly]([dg] As DJDataGridView, Byval [bReadOnly] as Boolean)
-    Private Delegate Function [DEL_GetControlSize]([ctl] As Control) as System.Drawing.Size
-    Private Delegate Function [DEL_GetControllocation]([ctl] As Control) as System.Drawing.Point
-    Private Delegate Sub [DEL_SetTextBoxText]([txtbox] As DJTextBox, ByVal [txt] As String)
-    Private Delegate Function [DEL_GetTextBoxText]([txtbox] As DJTextBox) As String
-    Private Delegate Function [DEL_GetLabelText]([lbl] As Label) As String
-    Private Delegate Sub [DEL_SetDTPValue]([dtp] As DateTimePicker, ByVal [value] As Date)
-
-#End Region
 
     Private Function GetRadioButtonValue_THREADSAFE(ByVal rdo As RadioButton) As Boolean
         ' From a worker thread, Enter and Log run twice, once per pass. The outer elapsed time

@@ -20,26 +20,6 @@ Imports Reports.Modules.Reporting.Services.Interfaces
 Partial Public Class frmInvoiceViewer
     Inherits DevExpress.XtraEditors.XtraUserControl
 
-    Friend WithEvents dgMain As ControlsLib.DJDataGridView
-    Friend WithEvents colCheck As DataGridViewCheckBoxColumn
-    Friend WithEvents colClient As DataGridViewTextBoxColumn
-    Friend WithEvents colBankBalance As DataGridViewTextBoxColumn
-    Friend WithEvents toolbar As DevExpress.XtraBars.Bar
-    Friend WithEvents bbcboFilters As DevExpress.XtraBars.BarEditItem
-    Friend WithEvents bbShowBalances As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents bbApprove As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents bbPayInvoices As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents bbpbMain As DevExpress.XtraBars.BarEditItem
-    Friend WithEvents bbsbMain As DevExpress.XtraBars.BarStaticItem
-
-    Private bIsLoading As Boolean
-
-    Private mType, mID As Integer 'create SQL to load
-    Private curIVC As InvoiceViewerConfig
-
-    Private mAtHome As Boolean
-    Private mExcludeAutoLoad As Boolean
-
     ''' <summary>
     ''' This loads the invoices for the selected tree node, flags vendors whose insurance payments
     ''' are held, and sets the approve and pay buttons from the user's roles.

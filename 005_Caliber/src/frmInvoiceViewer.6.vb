@@ -185,7 +185,7 @@ Partial Public Class frmInvoiceViewer
 
                     ' Each invoice is opened modally with the fix flag set, one at a time. The
                     ' count below is the number of forms shown, not a confirmed number of fixes.
-                    Dim InvEntry As New AP___Invoice_Entry.frmInvoiceEntry(0, 0, InvID, gUsr, False)
+                    Dim InvEntry As New AP___Invoice_Entry.frmInvoiceEntry(0, 0, InvID, gUsr, False, Nothing)
                     InvEntry.RunTelleVanAutomatedFix = True
                     InvEntry.ShowDialog()
                     c = c + 1
@@ -219,7 +219,7 @@ Partial Public Class frmInvoiceViewer
             ' The old process opens a non-modal form kept in fInv. The new process opens modally
             ' and needs _invoiceEntry to be set, otherwise the user sees an error message.
             If Not Globals.DT.UseNewAPProcess() Then
-                fInv = New AP___Invoice_Entry.frmInvoiceEntry(0, 0, 0, gUsr)
+                fInv = New AP___Invoice_Entry.frmInvoiceEntry(0, 0, 0, gUsr, False, Nothing)
 
                 If LoadBlank Then fInv.ResetSizeAndLoc()
 

@@ -35,7 +35,7 @@ Partial Public Class frmInvoiceViewer
                             ' Invoices under an insurance hold are left out of the payment list
                             ' but still go through the line-item check below.
                             If Not xNullFunctions.bNull(CType(dgr.Tag, DataRow).Item("InsurancePaymentHold"), False) Then
-                                Dim ir As New InvoiceViewerRecord(dgr.Tag)
+                                Dim ir As New InvoiceViewerRecord(dgr.Tag, Nothing)
                                 checkedInvoices.Add(ir)
                             Else
                                 ' holdCount counts distinct payees, not invoices. For example,

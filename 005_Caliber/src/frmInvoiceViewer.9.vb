@@ -105,7 +105,6 @@ Partial Public Class frmInvoiceViewer
         End Using
     End Sub
 
-    Private Delegate Function DEL_GetkwComboBoxSelectedItem(ByVal cmb As SharedObjects.kwCombobox) As Object
     Private Function GetKWComboSelectedItemTHREADSAFE(ByVal cmb As SharedObjects.kwCombobox) As Object
         Using LoggingService.MethodTimeLogger.[Scope](MethodBase.GetCurrentMethod(), "AP.Invoice Viewer", cmb)
       Try
@@ -121,7 +120,6 @@ Partial Public Class frmInvoiceViewer
         End Using
     End Function
 
-    Private Delegate Function DEL_GetkwComboBoxItemCount(ByVal cmb As SharedObjects.kwCombobox) As Integer
     Private Function GetKWComboBoxItemCountTHREADSAFE(ByVal cmb As SharedObjects.kwCombobox) As Integer
         Using LoggingService.MethodTimeLogger.[Scope](MethodBase.GetCurrentMethod(), "AP.Invoice Viewer", cmb)
       Try
@@ -137,7 +135,6 @@ Partial Public Class frmInvoiceViewer
         End Using
     End Function
 
-    Private Delegate Sub DEL_SetkwComboBoxSelectedItem(ByVal cmb As SharedObjects.kwCombobox, ByVal item As Object)
     Private Sub SetKWComboSelectedItemTHREADSAFE(ByVal cmb As SharedObjects.kwCombobox, ByVal item As Object)
         Using LoggingService.MethodTimeLogger.[Scope](MethodBase.GetCurrentMethod(), "AP.Invoice Viewer", cmb, item)
       Try
@@ -153,7 +150,6 @@ Partial Public Class frmInvoiceViewer
         End Using
     End Sub
 
-    Private Delegate Function DEL_GetComboBoxSelectedItem(ByVal cmb As ControlsLib.BMComboBox) As Object
     Private Function GetComboSelectedItemTHREADSAFE(ByVal cmb As ControlsLib.BMComboBox) As Object
         Using LoggingService.MethodTimeLogger.[Scope](MethodBase.GetCurrentMethod(), "AP.Invoice Viewer", cmb)
       Try
@@ -169,7 +165,6 @@ Partial Public Class frmInvoiceViewer
         End Using
     End Function
 
-    Private Delegate Function DEL_GetComboBoxSelectedIndex(ByVal cmb As ControlsLib.BMComboBox) As Integer
     Private Function GetComboSelectedIndexTHREADSAFE(ByVal cmb As ControlsLib.BMComboBox) As Integer
         Using LoggingService.MethodTimeLogger.[Scope](MethodBase.GetCurrentMethod(), "AP.Invoice Viewer", cmb)
       Try
@@ -217,7 +212,6 @@ Partial Public Class frmInvoiceViewer
         End Using
     End Sub
 
-    Private Delegate Function DEL_GetDGRowCount(ByVal dg As ControlsLib.DJDataGridView) As Integer
     Private Function GetDGRowCount_THREADSAFE(ByVal dg As ControlsLib.DJDataGridView) As Integer
         Using LoggingService.MethodTimeLogger.[Scope](MethodBase.GetCurrentMethod(), "AP.Invoice Viewer", dg)
       Try

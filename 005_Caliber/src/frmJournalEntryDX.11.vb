@@ -16,15 +16,15 @@ Partial Public Class frmJournalEntryDX
     Private Sub bwLoadAccounts_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bwLoadAccounts.DoWork
         ' The grid stays disabled while combo rows load on the worker. RunWorkerCompleted
         ' re-enables it even if the work fails.
-        MyBase.SetControlEnable_THREADSAFE(dgMain, False)
-        MyBase.LoadComboRows_ThreadSafe()
+        Me.SetControlEnable_THREADSAFE(dgMain, False)
+        Me.LoadComboRows_ThreadSafe()
     End Sub
 
     Private Sub bwLoadAccounts_ProgressChanged(sender As Object, e As System.ComponentModel.ProgressChangedEventArgs) Handles bwLoadAccounts.ProgressChanged
     End Sub
 
     Private Sub bwLoadAccounts_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwLoadAccounts.RunWorkerCompleted
-        MyBase.SetControlEnable_THREADSAFE(dgMain, True)
+        Me.SetControlEnable_THREADSAFE(dgMain, True)
     End Sub
 
     Private Sub gvMain_CellValueChanged(sender As Object, e As DevExpress.XtraGrid.Views.Base.CellValueChangedEventArgs) Handles gvMain.CellValueChanged

@@ -17,7 +17,6 @@ Partial Public Class frmJournalEntryDX
 
 #Region "Delegates For Thread Safety"
 
-    Private Delegate Sub DEL_SetDGColumnvisible(ByVal dg As GridControl, ByVal col As GridColumn, ByVal bvisible As Boolean)
     Private Sub SetDGColumnVisible_THREADSAFE(ByVal dg As GridControl, ByVal col As GridColumn, ByVal bvisible As Boolean)
         Dim sw As Stopwatch = Stopwatch.StartNew
         Dim MDEL As DEL_SetDGColumnvisible
@@ -40,7 +39,6 @@ Partial Public Class frmJournalEntryDX
             MethodTimeLogger.Log(System.Reflection.MethodInfo.GetCurrentMethod(), sw.ElapsedMilliseconds, "GL.Make Journal Entries")
         End Try
     End Sub
-    Private Delegate Sub DEL_SetControlEnable(ByVal ctl As Control, ByVal bEnabled As Boolean)
     Private Sub SetControlEnable_THREADSAFE(ByVal ctl As Control, ByVal bEnabled As Boolean)
         Dim sw As Stopwatch = Stopwatch.StartNew
         Dim MDEL As DEL_SetControlEnable
@@ -61,7 +59,6 @@ Partial Public Class frmJournalEntryDX
         End Try
     End Sub
 
-    Private Delegate Sub DEL_SetkwComboBoxSelectedIndex(ByVal cmb As kwCombobox, ByVal Index As Integer)
     Private Sub SetKWComboSelectedIndex_THREADSAFE(ByVal cmb As kwCombobox, ByVal Index As Integer)
         Dim sw As Stopwatch = Stopwatch.StartNew
         Dim MDEL As DEL_SetkwComboBoxSelectedIndex
@@ -80,7 +77,6 @@ Partial Public Class frmJournalEntryDX
         End Try
     End Sub
 
-    Private Delegate Function DEL_GetkwComboBoxSelectedItem(ByVal cmb As kwCombobox) As Object
     Private Function GetKWComboSelectedItemTHREADSAFE(ByVal cmb As kwCombobox) As Object
         Dim sw As Stopwatch = Stopwatch.StartNew
         Dim MDEL As DEL_GetkwComboBoxSelectedItem
@@ -101,7 +97,6 @@ Partial Public Class frmJournalEntryDX
         End Try
     End Function
 
-    Private Delegate Function DEL_GetkwCombo(ByVal cmb As kwCombobox) As kwCombobox
     Private Function GetKWComboBoxTHREADSAFE(ByVal cmb As kwCombobox) As kwCombobox
         Dim sw As Stopwatch = Stopwatch.StartNew
         Dim MDEL As DEL_GetkwCombo
@@ -121,7 +116,6 @@ Partial Public Class frmJournalEntryDX
             MethodTimeLogger.Log(System.Reflection.MethodInfo.GetCurrentMethod(), sw.ElapsedMilliseconds, "GL.Make Journal Entries")
         End Try
     End Function
-    Private Delegate Function DEL_GetkwComboBoxItemCount(ByVal cmb As kwCombobox) As Integer
     Private Function GetKWComboBoxItemCountTHREADSAFE(ByVal cmb As kwCombobox) As Integer
         Dim sw As Stopwatch = Stopwatch.StartNew
         Dim MDEL As DEL_GetkwComboBoxItemCount
@@ -142,7 +136,6 @@ Partial Public Class frmJournalEntryDX
             MethodTimeLogger.Log(System.Reflection.MethodInfo.GetCurrentMethod(), sw.ElapsedMilliseconds, "GL.Make Journal Entries")
         End Try
     End Function
-    Private Delegate Function DEL_GetkwComboBoxItem(ByVal ccmb As kwCombobox, ByVal index As Integer) As Object
     Private Function GetKWComboBoxItemTHREADSAFE(ByVal ccmb As kwCombobox, ByVal index As Integer) As Object
         Dim sw As Stopwatch = Stopwatch.StartNew
         Dim MDEL As DEL_GetkwComboBoxItem

@@ -50,7 +50,7 @@ Partial Public Class frmJournalEntryDX
 
     Private mARAccountsChanged As ArrayList
 
-    Private mDocBMP As Drawing.Bitmap
+    Private mDocBMP As System.Drawing.Bitmap
 
 
     Private mlGLEntriesForReport As List(Of GeneralLedgerEntry)

@@ -39,7 +39,7 @@ Public Class frmKBOverride
         curClient = CType(Globals.gCore.GetObjectFromIDFull(MainObjectTypes.Client, curClient.ClientID), Common_Objects.Client)
 
         'Set stuff visible depending on type
-        If itm.KBItemType = KBItemTypes.Violation Then
+        If itm.KBItemType = KBItem.KBItemTypes.Violation Then
             ' Score, type, reopen and process controls apply only to violation items. Other item
             ' types see just the quick picker and required action.
             pnlCScore.Visible = True
@@ -376,14 +376,14 @@ Public Class frmKBOverride
                     sFineAmt = ""
                     For i As Integer = 0 To arFAmts.Length - 1
                         If i = 0 Then
-                            sFineAmt &= FormatCurrency(arFAmts(i), Type:="$")
+                            sFineAmt &= FormatCurrency(arFAmts(i), CurrencySymbol:="$")
                         Else
-                            sFineAmt &= "; " & FormatCurrency(arFAmts(i), Type:="$")
+                            sFineAmt &= "; " & FormatCurrency(arFAmts(i), CurrencySymbol:="$")
                         End If
                     Next
 
                 Else
-                    sFineAmt = FormatCurrency(sFineAmt, Type:="$")
+                    sFineAmt = FormatCurrency(sFineAmt, CurrencySymbol:="$")
                 End If
 
                 With cRw

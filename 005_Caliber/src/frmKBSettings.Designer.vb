@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmKBSettings
-    Inherits Caliber.Common_Objects.ToolboxBase
+    Inherits Common_Objects.ToolboxBase
 
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _

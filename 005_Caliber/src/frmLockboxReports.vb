@@ -179,7 +179,7 @@ Public Class frmLockboxReports
                 ' A report with no bank batch (BBID 0 or less) cannot be rebuilt and is silently
                 ' skipped.
                 If bbID > 0 Then
-                    Dim bbParam As System.Data.OleDb.OleDbParameter() = New ArrayList({AlmeVo.BuildParam.BuildParam(Data.OleDb.OleDbType.Integer, bbID, "@BankBatchID", ParameterDirection.Input, 0)}).ToArray(GetType(System.Data.OleDb.OleDbParameter))
+                    Dim bbParam As System.Data.OleDb.OleDbParameter() = New ArrayList({AlmeVo.BuildParam.BuildParam(System.Data.OleDb.OleDbType.Integer, bbID, "@BankBatchID", ParameterDirection.Input, 0)}).ToArray(GetType(System.Data.OleDb.OleDbParameter))
 
                     Dim ds As New DataSet
                     Dim tTable As String = ""

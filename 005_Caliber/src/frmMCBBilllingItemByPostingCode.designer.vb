@@ -21,7 +21,7 @@ Partial Class frmMCBBilllingItemByPostingCode
     Private Sub InitializeComponent()
         Me.btnSave = New ControlsLib.DJButton()
         Me.btnCancel = New ControlsLib.DJButton()
-        Me.cboBillingItems = New DevExpress.XtraEditors.ComboBox()
+        Me.cboBillingItems = New DevExpress.XtraEditors.ComboBoxEdit()
         Me.Label2 = New System.Windows.Forms.Label()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmMCBBilllingItemByPostingCode))
         CType(Me.btnSave, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -109,6 +109,6 @@ Partial Class frmMCBBilllingItemByPostingCode
     End Sub
     Friend WithEvents btnSave As ControlsLib.DJButton
     Friend WithEvents btnCancel As ControlsLib.DJButton
-    Friend WithEvents cboBillingItems As DevExpress.XtraEditors.ComboBox
+    Friend WithEvents cboBillingItems As DevExpress.XtraEditors.ComboBoxEdit
     Friend WithEvents Label2 As System.Windows.Forms.Label
 End Class

@@ -162,7 +162,7 @@ Partial Public Class frmMCBTransactionAccount
                 newPC.RentsReceivedType = OrigPC.RentsReceivedType
                 newPC.RentalMgmtFeeCalculation = OrigPC.RentalMgmtFeeCalculation
                 newPC.PostingCode = "[REFUND] - " & OrigPC.PostingCode
-                newPC.Type = PostingCodeTypes.Refund
+                newPC.Type = AlmeVo.Enums.PostingCodeTypes.Refund
                 newPC.SystemHidden = True
                 newPC.PaymentPostingCodeID = OrigPC.ID
 
@@ -203,7 +203,7 @@ Partial Public Class frmMCBTransactionAccount
                 newPC.RentsReceivedType = OrigPC.RentsReceivedType
                 newPC.RentalMgmtFeeCalculation = OrigPC.RentalMgmtFeeCalculation
                 newPC.PostingCode = "[CREDIT] - " & OrigPC.PostingCode
-                newPC.Type = PostingCodeTypes.Credit
+                newPC.Type = AlmeVo.Enums.PostingCodeTypes.Credit
                 newPC.SystemHidden = True
 
                 ' Save runs before the UPDATE because the UPDATE needs the ID that Save assigns.

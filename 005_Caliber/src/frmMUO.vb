@@ -680,6 +680,6 @@ Public Class frmMUO
     End Sub
 
     Private Sub frmMUO_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
-        Caliber.ThemeTools.Functions.PaintGradient(Me.ClientRectangle, e)
+        ThemeTools.Functions.PaintGradient(Me.ClientRectangle, e)
     End Sub
 End Class

@@ -148,7 +148,7 @@ Partial Public Class frmMain
             End If
             ' NumRecs and NewBatchID are filled by reference. NumRecs feeds both the saved report
             ' and the completion message.
-            If Not autoArp.RunLockboxImportProc(imp.ImportProc.ImportDefinitionName, dtConvertedData, NumRecs, sDesc, DT.ConnectionString, DT.URL, DT.ConnectionType, bAutoRunApplications, LockboxFileID, 1, NewBatchID, 0, erMsg) Then
+            If Not autoArp.RunLockboxImportProc(imp.ImportProc.ImportDefinitionName, dtConvertedData, NumRecs, sDesc, DT.ConnectionString, DT.URL, DT.ConnectionType, bAutoRunApplications, LockboxFileID, AlmeVo.Enums.LockboxSources.BankFile, NewBatchID, 0, erMsg) Then
                 MsgBox("The process has failed for the following reason:" & vbCrLf & erMsg, MsgBoxStyle.Exclamation, gBrandName)
                 Return False
             Else
@@ -260,8 +260,8 @@ Partial Public Class frmMain
     End Function
 
     Private Sub MasterBankListToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MasterBankListToolStripMenuItem.ItemClick
-        Dim frmBank As New frmBankManagement
-        frmBank.LoadForm()
+        Dim frmBank As New frmBankManagement(False)
+        frmBank.LoadForm(False)
         frmBank.ShowDialog()
     End Sub
 

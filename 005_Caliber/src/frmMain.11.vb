@@ -25,14 +25,9 @@ Imports LoggingService
 Partial Public Class frmMain
     Inherits DevExpress.XtraEditors.XtraForm
 
-    Private Property mAdmin As ucAdmin
 
-    Public Property StatusText As String
 
-    Public Property StatusBarValue As Integer
 
-    Public Property StatusBarMaximum As Integer
-    Public Property SelectedNode As DevExpress.XtraTreeList.Nodes.TreeListNode
 
 #Region " Variables"
 

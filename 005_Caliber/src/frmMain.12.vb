@@ -158,7 +158,7 @@ Partial Public Class frmMain
                 fSaveDialog.DefaultExt = ".txt"
                 ' Month and day are not zero-padded, so month 1 day 11 and month 11 day 1 of the
                 ' same year give the same default name.
-                fSaveDialog.FileName = "NACHA" & Year(Date.Today) & Month(Date.Today) & Day(Date.Today)
+                fSaveDialog.FileName = "NACHA" & Year(Date.Today) & Month(Date.Today) & DateAndTime.Day(Date.Today)
                 If fSaveDialog.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                     FileSavePath = fSaveDialog.FileName
                     FilePath = FileSavePath ' string for the output file

@@ -349,7 +349,7 @@ Partial Public Class frmMain
                     Next
 
                     ' This constructor takes the end date before the start date.
-                    Dim pre1099Preview As New frmClient1099Preview(_selectedClients, ds, endDate, startDate, treatCDInvoicesAsStandard)
+                    Dim pre1099Preview As New Telmevia.frmClient1099Preview(_selectedClients, ds, endDate, startDate, treatCDInvoicesAsStandard)
                     pre1099Preview.ShowDialog()
                 End If
 

@@ -412,7 +412,7 @@ Partial Public Class frmMain
 #End Region
 
     Private Sub UpdateNextDuesAmountToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles UpdateNextDuesAmountToolStripMenuItem.ItemClick
-        Dim frm As New frmNextDuesOptions(frmNextDuesOptions.DuesOptions.AllClients)
+        Dim frm As New frmNextDuesOptions(frmNextDuesOptions.DuesOptions.AllClients, 0)
         frm.ShowDialog()
     End Sub
 

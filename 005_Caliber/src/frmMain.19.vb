@@ -7,7 +7,7 @@ Imports System.Text.Json
 Imports System.Threading
 Imports BelteLin
 Imports Caliber.ChartsSettings
-Imports Caliber.UtilityClasses
+Imports UtilityClasses
 Imports CaliberData
 Imports Common_Objects
 Imports Common_Objects.Globals
@@ -302,12 +302,12 @@ Partial Public Class frmMain
 #Region "Task Agent Integrations"
 
     Private Sub bbiTaskAgentConfiguration_ItemClick(sender As Object, e As ItemClickEventArgs) Handles bbiTaskAgentConfiguration.ItemClick
-        Dim tsc As New frmTaskAgentLogin(TaskAgentLoginTypes.NOPROMPT)
+        Dim tsc As New frmTaskAgentLogin(TASK_AGENT_PARTNER_ID)
         tsc.ShowDialog()
     End Sub
 
     Private Sub TaskAgentBarButtonItem_ItemClick(sender As Object, e As ItemClickEventArgs) Handles TaskAgentBarButtonItem.ItemClick
-        Dim taskAgentJobs As New frmTaskAgentJobs(TaskAgentLoginTypes.NOPROMPT)
+        Dim taskAgentJobs As New Telmevia.frmTaskAgentJobs(TASK_AGENT_PARTNER_ID)
         taskAgentJobs.StartPosition = FormStartPosition.CenterParent
         taskAgentJobs.ShowDialog()
     End Sub

@@ -321,7 +321,7 @@ Partial Public Class frmMain
     End Sub
 
     'Email Drag Drop
-    Private Sub frmMain_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs)
+    Private Sub frmMain_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragDrop
 
         Dim mList As New List(Of Common_Objects.OutlookMailObject)
         Dim ulList As New List(Of Common_Objects.OutlookMailObject)
@@ -355,7 +355,7 @@ Partial Public Class frmMain
                     Dim fileNames() As String = Nothing
                     Dim fileContents() As MemoryStream = Nothing
                     If e.Data.GetDataPresent("FileGroupDescriptorW") OrElse e.Data.GetDataPresent("FileGroupDescriptor") Then
-                        Dim outlookDataObject As New OutlookDataObject(e.Data)
+                        Dim outlookDataObject As New CaliberDocuments.OutlookDataObject(e.Data)
 
                         fileNames = CType(outlookDataObject.GetData("FileGroupDescriptorW"), String())
                         fileContents = CType(outlookDataObject.GetData("FileContents"), MemoryStream())

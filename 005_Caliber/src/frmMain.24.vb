@@ -16,6 +16,14 @@ Partial Public Class frmMain
         mAdmin.fDV.bwLoadDelinquencies_DoWork(Nothing, New System.ComponentModel.DoWorkEventArgs(Nothing))
     End Sub
 
+    ''' <summary>
+    ''' Loads the delinquency viewer's data for the dashboard charts; LoadDelinquencyForCharts runs
+    ''' it on a worker thread when the viewer holds no data yet.
+    ''' </summary>
+    Private Sub LoadDelinquencyChartData()
+        LoadAdminDelinquencies()
+    End Sub
+
     Private Class ScheduleTaskItem
         Private mSchedItem As Common_Objects.ScheduleItem
         Private mTask As Task

@@ -131,7 +131,7 @@ Partial Public Class frmMain
         If mAdmin.fDV.mDS?.Tables("D") Is Nothing Then
             ' The load runs on a worker thread. The lines after the Await resume on the UI
             ' context, where the viewer's controls can be touched.
-            Await Task.Run(AddressOf LoadDelinquencyChartData)
+            Await System.Threading.Tasks.Task.Run(AddressOf LoadDelinquencyChartData)
         End If
 
         mAdmin.fDV.mDS.AcceptChanges()

@@ -126,11 +126,11 @@ Partial Public Class frmMain
 		Return Nothing
 	End Function
 
-	Private Sub frmMain_GotFocus(ByVal sender As Object, ByVal e As EventArgs)
+	Private Sub frmMain_GotFocus(ByVal sender As Object, ByVal e As EventArgs) Handles Me.GotFocus
 		HideAdvancedSearchResultsWindow()
 	End Sub
 
-	Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
 		_logger = LoggingService.LogService.GetLogger(Me.GetType(), Nothing)
 
@@ -329,7 +329,7 @@ Partial Public Class frmMain
 
 	End Sub
 
-	Private Sub frmMain_MdiChildActivate(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub frmMain_MdiChildActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MdiChildActivate
 		If Me.ActiveMdiChild IsNot Nothing Then
 			ControlsLib.AutomationNameApplier.Apply(Me.ActiveMdiChild)
 		End If
@@ -506,7 +506,7 @@ Partial Public Class frmMain
 	''' Runs only on startup. SSO is tried first when a token was found, and the password login runs
 	''' only if SSO did not succeed.
 	''' </summary>
-	Private Sub frmMain_Shown(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub frmMain_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
 		If CheckMicrosoftOfficePresence(True) Then
 			WordRTFRegistryFix()
 		End If

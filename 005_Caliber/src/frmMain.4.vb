@@ -17,7 +17,6 @@ Imports Serilog
 Partial Public Class frmMain
     Inherits DevExpress.XtraEditors.XtraForm
 
-    Private Property mAdmin As ucAdmin
 
 
 #Region "Login/Logout Menu Event Handlers"

@@ -377,7 +377,7 @@ Partial Public Class frmMain
 
     End Function
 
-    Private Sub frmMain_FormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub frmMain_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         'Save the various settings for the app
         Try
             ' A minimized window's bounds are not its usable size and position, so nothing is
@@ -449,7 +449,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub frmMain_Move(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmMain_Move(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Move
         ' The field always holds the latest location, since every move overwrites it.
         mReferenceLocation = Me.Location
         HideAdvancedSearchResultsWindow()
@@ -459,18 +459,18 @@ Partial Public Class frmMain
         EventFactory.Factory.RaiseHideAdvancedSearchResults()
     End Sub
 
-    Private Sub frmMain_Resize(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmMain_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         If Me.WindowState = FormWindowState.Minimized Then
             ' The toolbox panel is closed whenever the window is minimized.
             CloseToolboxPanel()
         End If
     End Sub
 
-    Private Sub frmMain_ResizeBegin(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmMain_ResizeBegin(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeBegin
         HideAdvancedSearchResultsWindow()
     End Sub
 
-    Private Sub frmMain_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmMain_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd
 
     End Sub
 

@@ -45,8 +45,9 @@ Partial Public Class frmMain
         GCwrap.UseGarbageCollector = o.UseGarbageCollector
 
         ' Windows Forms and COM-based controls expect the UI thread to be single-threaded
-        ' apartment.
-        Threading.Thread.CurrentThread.SetApartmentState(Threading.ApartmentState.STA)
+        ' apartment. A running thread can only be set to the state it has (Mono refuses any
+        ' set on a running thread), so it is set only when it is not STA yet.
+        If Threading.Thread.CurrentThread.GetApartmentState() <> Threading.ApartmentState.STA Then Threading.Thread.CurrentThread.SetApartmentState(Threading.ApartmentState.STA)
         ' The theme is loaded before the theme menu items are matched below, because that loop
         ' reads sCurrentThemeName.
         LoadCurrentTheme(False)
@@ -352,7 +353,7 @@ Partial Public Class frmMain
 #Region "QUAVENO"
     Private AllianceReturnCode As String
     Private AllianceReturnMessage As String
-    Friend WithEvents oCheckPrintingWrapper As APVBCheckPrinting.APVBCheckPrintingWrapper = Nothing
+    Friend WithEvents oCheckPrintingWrapper As APCheckPrinting.OldWrapper = Nothing
 
     Private talberoLastRunDate As Date = xNullFunctions.dNull(Nothing, 0, True)
     Private talberoCutoffDate As Date = xNullFunctions.dNull(Nothing, 0, True)
@@ -365,7 +366,6 @@ Partial Public Class frmMain
 
 #Region "Alerts"
     Friend oAlertsWrapper As New AlertEngine.OldWrapper
-    Private WithEvents frmReports As frmPrintPreview = Nothing
 
 #End Region
 
@@ -436,6 +436,9 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub CreateFileFromEmbeddedResource(sDirectory As String, sFileName As String)
         Try
+            ' The folders are written with backslashes; on a system whose separator is another
+            ' character they are turned into it, so the nested folders are really made.
+            sDirectory = sDirectory.Replace("\"c, IO.Path.DirectorySeparatorChar)
             ' sDirectory is a relative path, so it resolves against the process's current
             ' directory.
             If Not Directory.Exists(sDirectory) Then

@@ -35,7 +35,6 @@ Imports DevExpress.XtraGrid
 Imports Caliber.TaskAgent.Classes
 Imports Caliber.TaskAgent
 Imports DevExpress.XtraEditors.Controls
-Imports Action = System.Action
 Imports Integrations
 Imports DevExpress.Utils
 
@@ -57,7 +56,7 @@ Partial Public Class frmMain
     Dim WithEvents frmL As CaliberData.frmLogin
     Dim WithEvents fUsers As frmUsers
     Dim WithEvents fVendMgmt As AP___Vendor_Management.frmDXMain
-    Dim WithEvents fInvEntry As AP___Invoice_Entry.frmInvoiceEntry
+    Friend WithEvents fInvEntry As AP___Invoice_Entry.frmInvoiceEntry
     Dim WithEvents fTimeTracking As frmTimeTracking
 
     Private cp As ConnectionParameters
@@ -134,7 +133,7 @@ Partial Public Class frmMain
     ''' <remarks></remarks>
     Private fMO As QUAVENO.frmMatchOwner
 
-    Private frmProgressForm As frmProgressDialog
+    Private frmProgressForm As ReportGenUtility.frmProgressDialog
 
     ''' <summary>
     ''' A Public Const is compiled into every assembly that references it. Changing the value only

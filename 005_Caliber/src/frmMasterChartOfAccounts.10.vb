@@ -113,7 +113,7 @@ Partial Public Class frmMasterChartOfAccounts
                         Dim dtList As New List(Of String)
                         ' The existing items are replaced only when the date request succeeds. On
                         ' failure the list is left as it was and no message is shown.
-                        If elmenia.GetStatementDates(AccountTypes.Bank, Act.BankAccountNumber, dtList, ErrorText) = True Then
+                        If elmenia.GetStatementDates(AccountTypes.BankAccount, Act.BankAccountNumber, dtList, ErrorText) = True Then
                             For Each mi As ToolStripMenuItem In ViewBankStatementToolStripMenuItem.DropDownItems
                                 RemoveHandler mi.Click, AddressOf GetELMENIAStatement
                             Next

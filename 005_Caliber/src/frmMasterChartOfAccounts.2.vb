@@ -1,5 +1,4 @@
 Imports System.ComponentModel
-Imports APClasses.Globals
 Imports CaliberData
 Imports Caliber.Common
 Imports CaliberPrinting

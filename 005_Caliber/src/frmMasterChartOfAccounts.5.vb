@@ -410,7 +410,6 @@ Partial Public Class frmMasterChartOfAccounts
     ''' marshalled to the control's UI thread with Invoke. Invoke waits, so the caller blocks until
     ''' the UI thread has run it. The re-entered call finds InvokeRequired False and sets the value.
     ''' </summary>
-    Private Delegate Sub DEL_SetGridControlDataSource(ByVal gc As DevExpress.XtraGrid.GridControl, ByVal datasource As Object)
     Private Sub SetGridControlDataSource_THREADSAFE(ByVal gc As DevExpress.XtraGrid.GridControl, ByVal datasource As Object)
         ' The arguments are passed to the method logger as an object array, together with the
         ' screen name.
@@ -437,7 +436,6 @@ Partial Public Class frmMasterChartOfAccounts
         End Try
     End Sub
 
-    Private Delegate Sub DEL_SetGridColumnVisible(ByVal gc As DevExpress.XtraGrid.GridControl, ByVal col As DevExpress.XtraGrid.Columns.GridColumn, ByVal value As Boolean)
     Private Sub SetGridColumnVisible_THREADSAFE(ByVal gc As DevExpress.XtraGrid.GridControl, ByVal col As DevExpress.XtraGrid.Columns.GridColumn, ByVal value As Boolean)
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod, "GL.Master Chart of Accounts", New Object() {gc, col, value}, False)
         Dim oTimeLogger As Stopwatch = Stopwatch.StartNew()
@@ -461,7 +459,6 @@ Partial Public Class frmMasterChartOfAccounts
         End Try
     End Sub
 
-    Private Delegate Sub DEL_SetGridColumnVisibleIndex(ByVal gc As DevExpress.XtraGrid.GridControl, ByVal col As DevExpress.XtraGrid.Columns.GridColumn, ByVal value As Integer)
     Private Sub SetGridColumnVisibleIndex_THREADSAFE(ByVal gc As DevExpress.XtraGrid.GridControl, ByVal col As DevExpress.XtraGrid.Columns.GridColumn, ByVal value As Integer)
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod, "GL.Master Chart of Accounts", New Object() {gc, col, value}, False)
         Dim oTimeLogger As Stopwatch = Stopwatch.StartNew()
@@ -481,7 +478,6 @@ Partial Public Class frmMasterChartOfAccounts
         End Try
     End Sub
 
-    Private Delegate Sub DEL_SetGridColumnCaption(ByVal gc As DevExpress.XtraGrid.GridControl, ByVal col As DevExpress.XtraGrid.Columns.GridColumn, ByVal value As String)
     Private Sub SetGridColumnCaption_THREADSAFE(ByVal gc As DevExpress.XtraGrid.GridControl, ByVal col As DevExpress.XtraGrid.Columns.GridColumn, ByVal value As String)
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod, "GL.Master Chart of Accounts", New Object() {gc, col, value}, False)
         Dim oTimeLogger As Stopwatch = Stopwatch.StartNew()
@@ -501,7 +497,6 @@ Partial Public Class frmMasterChartOfAccounts
         End Try
     End Sub
 
-    Private Delegate Sub DEL_ClearDGRows(ByVal dg As DataGridView)
     Private Sub ClearDGRows_THREADSAFE(ByVal dg As DataGridView)
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod, "GL.Master Chart of Accounts", New Object() {dg}, False)
         Dim oTimeLogger As Stopwatch = Stopwatch.StartNew()

@@ -11,7 +11,6 @@ Imports DevExpress.XtraEditors
 Imports SharedObjects
 Imports CommonObjects.Enumerations
 Imports CaliberData
-Imports DataCore.Globals 'DataCore Conversion
 
 Imports AlmeVo
 Imports APClasses

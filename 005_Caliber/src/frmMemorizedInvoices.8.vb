@@ -28,7 +28,7 @@ Partial Public Class frmMemorizedInvoices
                ' The loop runs only when num is greater than 1.
                If (num > 1) Then
                    For i = 1 To num
-                       Dim appOver As Approval = New APClasses.Approval(Me.Globals.DT.ConnectionString, Me.Globals.DT.URL, Me.Globals.DT.ConnectionType, Globals.gUsr.RefID)
+                       Dim appOver As Approval = New APClasses.Approval(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, Globals.gUsr.RefID)
                        appOver.ApprovalDate = Now
                        appOver.ApproverID = Globals.gUsr.RefID
                        appOver.ApproverName = Globals.gUsr.DisplayFL
@@ -41,7 +41,7 @@ Partial Public Class frmMemorizedInvoices
                        appOver.State = ObjectStates.Add
                        inv.PendingApprovals.Add(appOver)
 
-                       Dim paWF3 As WorkFlowAction = New WorkFlowAction()
+                       Dim paWF3 As Common_Objects.WorkFlowAction = New Common_Objects.WorkFlowAction()
                        paWF3.ActionDate = Now
                        ' AP maps to APOverride and Manager to ManagerOverride. Any other approver
                        ' type falls through to BoardOverride.
@@ -51,9 +51,9 @@ Partial Public Class frmMemorizedInvoices
                        paWF3.Notes = ""
                        ' The role word follows the same mapping as ActionType, so the note and
                        ' the action type always agree.
-                       paWF3.Notes = Me.Globals.gUsr.DisplayFL & " overrode all remaining " & IIf(ApproverType = Approval.ApproverTypes.AP, "AP", IIf(ApproverType = Approval.ApproverTypes.Manager, "Manager", "Board")) & " approvals (via 'generate memorized invoice' process)."
-                       paWF3.PersonID = Me.Globals.gUsr.RefID
-                       paWF3.PersonType = WorkFlowAction.PersonTypes.User
+                       paWF3.Notes = Globals.gUsr.DisplayFL & " overrode all remaining " & IIf(ApproverType = Approval.ApproverTypes.AP, "AP", IIf(ApproverType = Approval.ApproverTypes.Manager, "Manager", "Board")) & " approvals (via 'generate memorized invoice' process)."
+                       paWF3.PersonID = Globals.gUsr.RefID
+                       paWF3.PersonType = Common_Objects.WorkFlowAction.PersonTypes.Employee
                        inv.NewWorkFlowActions.Add(paWF3)
                    Next
                End If
@@ -81,7 +81,7 @@ Partial Public Class frmMemorizedInvoices
 
                ' A failed query returns an empty string rather than throwing. Callers must treat
                ' "" as "no number generated".
-               If Me.Globals.DT.SelectScalarString(q, ret, err) = True Then
+               If Globals.DT.SelectScalarString(q, ret, err) = True Then
                    Return ret
                Else
                    Return ""
@@ -108,7 +108,7 @@ Partial Public Class frmMemorizedInvoices
                q = "SELECT dbo.GetPayeeName(" & iNull(pType, 1) & ", " & iNull(pID, 1) & ")"
 
                ' As with invoice numbers, a failed lookup yields "" instead of an exception.
-               If Me.Globals.DT.SelectScalarString(q, ret, err) = True Then
+               If Globals.DT.SelectScalarString(q, ret, err) = True Then
                    Return ret
                Else
                    Return ""
@@ -131,7 +131,7 @@ Partial Public Class frmMemorizedInvoices
                Dim qt As String = ""
                ' The client's configured AP GL account takes precedence over the one passed in.
                qt = "SELECT APGLAccountID FROM Clients WHERE ClientID = " & iNull(ClientID, 1)
-               If Me.Globals.DT.SelectScalarInteger(qt, loc, err) = True Then Return loc
+               If Globals.DT.SelectScalarInteger(qt, loc, err) = True Then Return loc
                ' APAccountID is used only when the client lookup fails.
                Return APAccountID
            Catch ex As System.Exception
@@ -164,7 +164,7 @@ Partial Public Class frmMemorizedInvoices
            Dim stopwatch As Stopwatch = Stopwatch.StartNew()
            Try
                If (dgMain.SelectedRows.Count > 0) Then
-                   Dim data As New APApplicationLayer.APInvoiceEntry(Me.Globals.DT.ConnectionString, Me.Globals.DT.URL, Me.Globals.DT.ConnectionType, Globals.gUsr.RefID, Globals.gUsr.Username, Globals.gUsr.Password, Globals.gUsr.DisplayFL)
+                   Dim data As New APApplicationLayer.APInvoiceEntry(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, Globals.gUsr.RefID, Globals.gUsr.Username, Globals.gUsr.Password, Globals.gUsr.DisplayFL)
                    ' Grid rows carry their source DataRow in Tag. The cache and the grid share
                    ' these rows, so edits to dr show up in both.
                    Dim dr As DataRow = dgMain.SelectedRows(0).Tag
@@ -226,7 +226,7 @@ Partial Public Class frmMemorizedInvoices
            LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "AP.Memorized Invoices", New Object() {clientID, invoiceID}, False)
            Dim stopwatch As Stopwatch = Stopwatch.StartNew()
            Try
-               Dim data As New APApplicationLayer.APInvoiceEntry(Me.Globals.DT.ConnectionString, Me.Globals.DT.URL, Me.Globals.DT.ConnectionType, Globals.gUsr.RefID, Globals.gUsr.Username, Globals.gUsr.Password, Globals.gUsr.DisplayFL)
+               Dim data As New APApplicationLayer.APInvoiceEntry(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, Globals.gUsr.RefID, Globals.gUsr.Username, Globals.gUsr.Password, Globals.gUsr.DisplayFL)
                Dim recurr As RecurrenceABS = data.Recurrence(invoiceID)
                ' The dialog receives recurr itself and recurr is saved afterward. These originals
                ' must be captured before ShowDialog, or the comparisons below could not detect a

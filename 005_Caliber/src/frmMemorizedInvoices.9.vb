@@ -165,7 +165,7 @@ Partial Public Class frmMemorizedInvoices
 
             ' The report reads dgMain directly, so the hidden check column and the spacer must be
             ' in place before this call.
-            Dim dgr As New Reports.DataGridReport(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, SharedObjects.Globals.gUsr), dgMain, "Memorized Invoices", , 2)
+            Dim dgr As New Reports.DataGridReport(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, SharedObjects.Globals.gUsr), dgMain, "Memorized Invoices", "", 2)
             Dim sMsg As String = ""
 
             If Not dgr.RunReport(sMsg) Then

@@ -14,7 +14,7 @@ Public Class frmMutualPaySettings
         mBCS = bcs
 
         ' bcs must not be Nothing. Settings with names outside these four types are skipped.
-        For Each bcst As Bank.BankCredentialSettings.BankCredentialSetting In mBCS.BankCredentialSettings
+        For Each bcst As Bank.BankCredentialSettings.BankCredentialSetting In mBCS.CredentialSettings
             Select Case CType(iNull(bcst.SettingName, 0, True), Enums.AdvancedIntegrationCredentialTypes)
                 Case Enums.AdvancedIntegrationCredentialTypes.ClientID
                     txtAAClientID.Text = SharedObjects.Functions.DECRYPT64(bcst.SettingValue)
@@ -44,7 +44,7 @@ Public Class frmMutualPaySettings
     End Property
 
     Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
-        For Each bcst As Bank.BankCredentialSettings.BankCredentialSetting In mBCS.BankCredentialSettings
+        For Each bcst As Bank.BankCredentialSettings.BankCredentialSetting In mBCS.CredentialSettings
             ' Every setting is flagged deleted first, and SetCredentialSetting clears the flag on
             ' the four it writes, so any other setting in the collection stays deleted on save.
             bcst.IsDeleted = True
@@ -71,7 +71,7 @@ Public Class frmMutualPaySettings
     Private Sub SetCredentialSetting(ByVal aict As Enums.AdvancedIntegrationCredentialTypes, ByVal settingvalue As String)
         Dim bcst As Bank.BankCredentialSettings.BankCredentialSetting = Nothing
 
-        For Each credentialSettings As Bank.BankCredentialSettings.BankCredentialSetting In mBCS.BankCredentialSettings
+        For Each credentialSettings As Bank.BankCredentialSettings.BankCredentialSetting In mBCS.CredentialSettings
             If iNull(credentialSettings.SettingName, 0, True) = iNull(aict, 0, True) Then
                 bcst = credentialSettings
                 bcst.IsDeleted = False
@@ -81,7 +81,7 @@ Public Class frmMutualPaySettings
         If bcst Is Nothing Then
             bcst = New Bank.BankCredentialSettings.BankCredentialSetting
             bcst.SettingName = CStr(iNull(aict, 0, True))
-            mBCS.BankCredentialSettings.Add(bcst)
+            mBCS.CredentialSettings.Add(bcst)
         End If
 
         bcst.SettingValue = settingvalue

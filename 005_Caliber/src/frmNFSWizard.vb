@@ -6,6 +6,8 @@ Imports EmailLibrary.Email
 Imports EmailLibrary.Classes
 Imports Common_Objects
 Imports StaticObjects.Classes
+Imports Enums = AlmeVo.Enums
+Imports EmailAlertHelper = EmailLibrary.Classes.EmailAlertHelper
 
 ''' <summary>
 ''' Returned-item wizard for one AR transaction. Processing runs in order: reverse the entry, then
@@ -1170,7 +1172,7 @@ Public Class frmNFSWizard
                 ' Other banks need a lockbox record and a V1 bank integration; otherwise an
                 ' exception reports no support.
                 If art.LockboxRecordID > 0 Then
-                    Dim lbr As Integrations.Banking.LockboxRecord = CommonFunctions.GetLockboxRecord(art.LockboxRecordID)
+                    Dim lbr As Common_Objects.LockboxRecord = CommonFunctions.GetLockboxRecord(art.LockboxRecordID)
                     Dim bank As Integer = CommonFunctions.GetBankIdForDebitArAccount(art.ID)
                     Dim b As Bank = CommonFunctions.GetBank(bank, DT)
                     If b.IsBankIntegrationV1 Then

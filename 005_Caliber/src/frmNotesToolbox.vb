@@ -450,7 +450,7 @@ Public Class frmNotesToolbox
             ' forces a collection and finalizer pass, so its COM wrappers are released.
             xlApp.WindowState = Microsoft.Office.Interop.Excel.XlWindowState.xlNormal
             xlApp.Visible = True
-            Functions.releaseObject(xlApp)
+            Common_Objects.Globals.releaseObject(xlApp)
             xlApp = Nothing
             GCwrap.Collect()
             GCwrap.WaitForPendingFinalizers()

@@ -570,7 +570,7 @@ Public Class frmOwnerAccounts
                     ' not chosen the default mail client. Otherwise the default mailto handler
                     ' opens with the "; "-joined list.
                     If EmailLibrary.Email.IsEmailBeta(cParams) And Not u.UseDefaultEmailClient(cParams, SharedObjects.Globals.gUsr.RefID, msg) Then
-                        Dim fMainEmail As EmailFormsLibrary.Forms.frmMain = New EmailFormsLibrary.Forms.frmMain(sEmailAddresses, EmailFactory.Email.EmailProviders.Default, cParams, EmailFactory.Email.Setting.EmailSettingTypes.General, False, Nothing, "", "", False, ObjectTypes.UnitAccount, ua.ID, arFieldCodeList)
+                        Dim fMainEmail As EmailFormsLibrary.Forms.frmMain = New EmailFormsLibrary.Forms.frmMain(sEmailAddresses, EmailLibrary.Email.EmailProviders.Default, cParams, EmailLibrary.Email.EmailSettingTypes.EmailSettings, False, Nothing, "", "", False, ObjectTypes.UnitAccount, ua.ID, arFieldCodeList)
                         fMainEmail.Show()
                     Else
                         System.Diagnostics.Process.Start("mailto:" & sEmailAddresses)
@@ -776,7 +776,7 @@ Public Class frmOwnerAccounts
                         Dim blnSent As Boolean = False
 
                         Dim cParams = New ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr)
-                        Dim ea As New EmailLibrary.Email(cParams, EmailFactory.Email.EmailProviders.Default)
+                        Dim ea As New EmailLibrary.Email(cParams, EmailLibrary.Email.EmailProviders.Default)
                         If EmailLibrary.Email.IsEmailBeta(cParams) Then
                             Dim sendRecipients As New List(Of String)
                             Dim sendArray() = strTo.Split(";")
@@ -797,10 +797,10 @@ Public Class frmOwnerAccounts
                                                    New EmailLibrary.Classes.FieldCodeHelper("[WONum]", ""),
                                                    New EmailLibrary.Classes.FieldCodeHelper("[WorkOrderNumber]", ""),
                                                    New EmailLibrary.Classes.FieldCodeHelper("[ViolationNumber]", "")})
-                            ea.SendEmail(EmailFactory.Email.Setting.EmailSettingTypes.EscrowDocumentDelivery, False, sendRecipients, Nothing, arAttachments, "", "", msg, arFieldCodeList, Nothing, False, ObjectTypes.UnitAccount, gCore.CurrentUnitAccount.ID, Nothing)
+                            ea.SendEmail(EmailLibrary.Email.EmailSettingTypes.Escrow_Document, False, sendRecipients, Nothing, arAttachments, "", "", msg, arFieldCodeList, Nothing, False, ObjectTypes.UnitAccount, gCore.CurrentUnitAccount.ID, Nothing)
                         Else
 
-                            SendEmail(strTo, GetEmailAddressFromUserID(gUsr.RefID), gUsr.DisplayFL, New ArrayList, lstOtherAttachments, EmailFactory.Email.Setting.EmailSettingTypes.EscrowDocumentDelivery, msg)
+                            SendEmail(strTo, GetEmailAddressFromUserID(gUsr.RefID), gUsr.DisplayFL, New ArrayList, lstOtherAttachments, EmailFactory.Email.Setting.EmailSettingTypes.EscrowDocuments, msg)
                         End If
                     End If
 

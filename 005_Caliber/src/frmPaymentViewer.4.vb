@@ -6,6 +6,7 @@ Imports AlmeVo.Enums
 Imports Common_Objects
 Imports DevExpress.XtraEditors
 Imports Integrations.Banking
+Imports CheckImage = Integrations.Banking.CheckImage
 
 Partial Public Class frmPaymentViewer
     Inherits DevExpress.XtraEditors.XtraForm

@@ -1,5 +1,4 @@
 Imports System.ComponentModel
-Imports Common_Objects.Functions
 Imports DevExpress.XtraEditors
 Imports SharedObjects
 Imports AlmeVo
@@ -8,7 +7,6 @@ Partial Class frmPaymentViewer
     Inherits DevExpress.XtraEditors.XtraForm
 
 #Region "Delegates"
-    Private Delegate Sub DEL_Close()
 #End Region
 
 #Region "Load Form Items"
@@ -64,7 +62,7 @@ Partial Class frmPaymentViewer
                                                                     xNullFunctions.sNull(r.Item("AccountName"), 0, True), _
                                                                     xNullFunctions.iNull64(r("CheckNumber"), 0, True, Nothing), _
                                                                     xNullFunctions.sNull(r("PayeeName"), 0, True), _
-                                                                    Common_Objects.Functions.FormatCurrency(xNullFunctions.decNull(r("Amount"), 0, True, Nothing), -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault, "$"), _
+                                                                    Functions.FormatCurrency(xNullFunctions.decNull(r("Amount"), 0, True, Nothing), -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault, "$"), _
                                                                     xNullFunctions.bNull(r("Voided"), 0, True), _
                                                                     xNullFunctions.bNull(r("Reconciled"), 0, True))
 

@@ -164,7 +164,7 @@ Partial Public Class frmPaymentViewerDetails
             ' Only cleared, final electronic payments with a provider payment ID get the
             ' proof-of-payment PDF. Everything else reads stored images from the database.
             If curPayment.PaymentType1 = AlmeVo.Enums.PaymentTypes.AvidPayments AndAlso curPayment.AvidSubmissionStatus = "Cleared" AndAlso curPayment.AvidIsFinalState AndAlso curPayment.AvidPaymentID > 0 Then
-                bwAvidPoP = New ComponentModel.BackgroundWorker
+                bwAvidPoP = New System.ComponentModel.BackgroundWorker
                 bwAvidPoP.WorkerSupportsCancellation = True
                 bwAvidPoP.RunWorkerAsync()
                 ' The worker is started before the modal dialog because ShowDialog blocks. The

@@ -209,15 +209,15 @@ Partial Public Class frmPaymentViewerDetails
             ' whatever their names say. Top puts the check at 0 and the stubs at 368 and
             ' iTopMargin. Middle puts the check at 368. Bottom puts the check at iTopMargin. Any
             ' other position leaves all three at 0.
-            If ckSet.Position = CheckPositions.Top Then
+            If ckSet.Position = CheckSetting.CheckPosition.Top Then
                 iMarginTop = iLeftMargin
                 iMarginLeft = iRightMargin
                 iMarginBottom = iTopMargin
-            ElseIf ckSet.Position = CheckPositions.Middle Then
+            ElseIf ckSet.Position = CheckSetting.CheckPosition.Middle Then
                 iMarginLeft = iLeftMargin
                 iMarginTop = iRightMargin
                 iMarginBottom = iTopMargin
-            ElseIf ckSet.Position = CheckPositions.Bottom Then
+            ElseIf ckSet.Position = CheckSetting.CheckPosition.Bottom Then
                 iMarginLeft = iLeftMargin
                 iMarginBottom = iRightMargin
                 iMarginTop = iTopMargin
@@ -272,7 +272,7 @@ Partial Public Class frmPaymentViewerDetails
 
         Try
             Dim bReprint As Boolean = False
-            Dim frmR As New Global.AP.frmReason(Global.AP.frmReason.ReasonCodes.ReprintComments, curPayment.APBasis)
+            Dim frmR As New APVBCheckPrinting.frmReason(APVBCheckPrinting.frmReason.ReasonCodes.ReprintComments, curPayment.APBasis)
             ' A payment not yet printed goes straight to print with no reason form and no print
             ' dialog, using whatever pd1 settings are current. A printed payment needs both
             ' dialogs accepted.
@@ -360,7 +360,7 @@ Partial Public Class frmPaymentViewerDetails
             Dim sVoidReason As String = ""
             Dim dtVoidDate As Date = Today
             Dim sVoidComment As String = ""
-            Dim frmR As New Global.AP.frmReason(Global.AP.frmReason.ReasonCodes.VoidComments, curPayment.APBasis)
+            Dim frmR As New APVBCheckPrinting.frmReason(APVBCheckPrinting.frmReason.ReasonCodes.VoidComments, curPayment.APBasis)
             If frmR.ShowDialog <> DialogResult.OK Then Return False
             ' The round trip through a short date string drops the time of day, so the
             ' closing-date and posting-date checks below compare dates only.

@@ -204,7 +204,7 @@ Partial Public Class frmPaymentViewerDetails
                     End Try
 
                 ElseIf acc.Bank.IsBankIntegrationV2 Then
-                    Dim provider As String
+                    Dim provider As Caliber.BankingIntegration.Clients.IBankAccountProvider
                     Dim lockbox As String
                     Dim clearedDate As DateTime
                     Dim checkImagesRequest As CheckImagesRequest

@@ -75,11 +75,11 @@ Public Class frmPicRec
 
     Private Sub frmPicRec_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         If mSourceType = AlmeVo.Enums.ObjectTypes.Primary Then
-            Functions.PaintGradient(Me.ClientRectangle, e, Functions.GradientTypes.SuperiorBrown)
+            ThemeTools.Functions.PaintGradient(Me.ClientRectangle, e, ThemeTools.Functions.GradientTypes.SuperiorBrown)
         ElseIf mSourceType = AlmeVo.Enums.ObjectTypes.Secondary Then
-            Functions.PaintGradient(Me.ClientRectangle, e, Functions.GradientTypes.FarmBoyGreen)
+            ThemeTools.Functions.PaintGradient(Me.ClientRectangle, e, ThemeTools.Functions.GradientTypes.FarmBoyGreen)
         Else
-            Functions.PaintGradient(Me.ClientRectangle, e)
+            ThemeTools.Functions.PaintGradient(Me.ClientRectangle, e)
         End If
     End Sub
 

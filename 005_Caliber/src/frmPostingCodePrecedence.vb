@@ -121,6 +121,6 @@ Public Class frmPostingCodePrecedence
     End Sub
 
     Private Sub pbPostingCodeHelp_Click(sender As Object, e As EventArgs) Handles pbPostingCodeHelp.Click
-        GetNaviToolTip(sender)
+        ToolTips.ToolTipFunctions.GetNaviToolTip(sender)
     End Sub
 End Class

@@ -11,7 +11,7 @@ Imports AlmeVo.Globals
 Partial Public Class frmProblem
     Inherits DevExpress.XtraEditors.XtraForm
 
-    Private WithEvents fStatus As frmStatus, cppe As PrintEngine
+    Private WithEvents fStatus As frmStatus
 
     Private Sub tsbTMCreateInvoice_Click(sender As Object, e As EventArgs) Handles tsbTMCreateInvoice.ItemClick
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "Toolboxes.Maintenance Viewer.Maintenance Problem", New Object() {sender, e}, False)
@@ -240,7 +240,7 @@ Partial Public Class frmProblem
             fStatus = New frmStatus("Preparing to generate this invoice document.", True, False, False) : fStatus.ShowDialog()
 
             If bPrintPrepSuccess AndAlso cppe.Documents.Count > 0 Then
-                For Each pd In cppe.Documents
+                For Each pd As CaliberPrinting.PrintDocument In cppe.Documents
                     ' Only the first document is used. The PDF is written next to the RTF, and
                     ' callers find it by swapping the extension.
                     If Not SaveRTFDocumentAs(pd.FilePathRTF, pd.FilePathPDF, 2, eMsg) Then

@@ -323,21 +323,6 @@ Partial Public Class frmProblem
 
     End Function
 
-    Private Sub tsbTMNewMaterials_Click(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles tsbTMNewMaterials.ItemClick
-        LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "Toolboxes.Maintenance Viewer.Maintenance Problem", New Object() {sender, e}, False)
-        Dim sw As Stopwatch = Stopwatch.StartNew()
-        Try
-
-        Catch ex As Exception
-            LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
-            Throw
-        Finally
-            sw.Stop()
-            LoggingService.MethodTimeLogger.Log(MethodBase.GetCurrentMethod(), sw.ElapsedMilliseconds, "Toolboxes.Maintenance Viewer.Maintenance Problem")
-        End Try
-
-    End Sub
-
     Private Sub pbHelp_Click(ByVal sender As Object, ByVal e As EventArgs) Handles pbHelp.Click
         LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "Toolboxes.Maintenance Viewer.Maintenance Problem", New Object() {sender, e}, False)
         Dim sw As Stopwatch = Stopwatch.StartNew()

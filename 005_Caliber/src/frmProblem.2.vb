@@ -13,6 +13,13 @@ Partial Public Class frmProblem
 #Region "Controls"
 #End Region
 
+    ''' <summary>
+    ''' The logger and the functional area ("Toolboxes.Maintenance Viewer") this form's timings
+    ''' are written under.
+    ''' </summary>
+    Private ReadOnly Logger As Serilog.ILogger = LoggingService.LogService.GetLogger(GetType(frmProblem))
+    Private Const LogFolder As String = "Toolboxes.Maintenance Viewer"
+
 #Region "Kill Form Routines"
     Private Sub frmProblem_Activated(sender As Object, e As EventArgs) Handles Me.Activated
         Using New LoggingService.MethodLogger(Logger, $"{LogFolder}.Maintenance Problem")

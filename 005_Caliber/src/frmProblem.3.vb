@@ -421,7 +421,7 @@ Partial Public Class frmProblem
             Try
                 If curUnit IsNot Nothing Then
                     Dim groupId As Integer = curUnit.GroupID
-                    Dim grp As New Group(groupId)
+                    Dim grp As New Common_Objects.Group(groupId)
                     Dim ua As UnitAccount = Nothing
 
                     Dim ds As New DataSet

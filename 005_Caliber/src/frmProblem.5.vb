@@ -68,7 +68,7 @@ Partial Public Class frmProblem
 						Dim aactId = aa
 						' FindAll returns an empty list, not Nothing, when no letter matches this
 						' action.
-						Dim letters = actionLetters.FindAll(Function(k) k.ProblemActionID = aactId.ActionID)
+						Dim letters = actionLetters.FindAll(Function(k) k.ProblemActionID = aactId.ID)
 
 						If letters IsNot Nothing Then
 

@@ -114,7 +114,7 @@ Public Class frmQUAVENOLockboxOptions
 
     Private Sub lblLastRun_TextChanged(sender As System.Object, e As System.EventArgs) Handles lblLastRun.TextChanged
         Dim tempControl As New System.Windows.Forms.Panel
-        Dim tempGraphics As Drawing.Graphics
+        Dim tempGraphics As System.Drawing.Graphics
         tempGraphics = tempControl.CreateGraphics
         ' Moves the Clear button to 8 pixels past the measured end of the last-run text, so it
         ' follows the label at any text length. For example, Left 68 plus a 61-pixel text gives

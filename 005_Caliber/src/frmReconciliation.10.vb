@@ -271,7 +271,7 @@ Partial Public Class frmReconciliation
             ' shown.
             If account.Bank.IsBankIntegrationV1 Then
                 Try
-                    buffer = BankIntegration.BankIntegrationFactory.GetIntegratedBank(bankIntegration).GetBankStatement(bankIntegration.CustomerId, lockboxCode, statementDate, CStr(bankAccountNumber))
+                    buffer = Global.BankIntegration.BankIntegrationFactory.GetIntegratedBank(bankIntegration).GetBankStatement(bankIntegration.CustomerId, lockboxCode, statementDate, CStr(bankAccountNumber))
                 Catch ex As ArgumentNullException
                     XtraMessageBox.Show(DirectCast(ex, ArgumentException).Message, "Your credentials are missing. Please check the Advanced Integration settings for the bank in your Master Bank List", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Return
@@ -329,7 +329,7 @@ Partial Public Class frmReconciliation
                     ' so the await inside it does not need the blocked UI thread to resume.
                     ' Failures arrive wrapped in an AggregateException and are shown by the
                     ' handler below.
-                    Dim statementFileResponse = Threading.Tasks.Task.Run(Function() provider.GetStatementFileAsync(statementRequest)).Result
+                    Dim statementFileResponse = Threading.Tasks.Task.Run(Function() provider.GetBankStatementById(statementRequest)).Result
                     Using FileStream As New IO.FileStream(statementFile, IO.FileMode.Create)
                         ' The stream is opened before decoding, so invalid base64 leaves an empty
                         ' file behind and is reported by the handler below.

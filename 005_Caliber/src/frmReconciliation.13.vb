@@ -404,4 +404,49 @@ Partial Public Class frmReconciliation
             LoggingService.MethodTimeLogger.Log(MethodBase.GetCurrentMethod(), sw.ElapsedMilliseconds, "GL.Reconciliation")
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Imports a bank's auto-reconciliation file for this account: the user picks the file and its
+    ''' bank format, the file's items are stored for the account up to the statement date, and the
+    ''' form is reloaded so the new items can be matched. A file that cannot be read is reported and
+    ''' nothing is reloaded.
+    ''' </summary>
+    Private Sub btnImport_Click(sender As Object, e As EventArgs) Handles btnImport.Click
+        LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "GL.Reconciliation", New Object() {sender, e}, False)
+        Dim sw = Stopwatch.StartNew()
+
+        Try
+            Dim filePath As String
+            Using dlg As New OpenFileDialog With {.Title = "Import Auto-Reconciliation File", .Filter = "All Files (*.*)|*.*", .CheckFileExists = True}
+                If dlg.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+                filePath = dlg.FileName
+            End Using
+
+            Dim formats As New List(Of Common_Objects.ListItem)
+            For Each fileType As BelteLin.AutoReconciliation.AutoRecFileType In [Enum].GetValues(GetType(BelteLin.AutoReconciliation.AutoRecFileType))
+                If fileType <> BelteLin.AutoReconciliation.AutoRecFileType.DataVault Then formats.Add(New Common_Objects.ListItem(fileType.ToString(), CInt(fileType)))
+            Next
+            Dim fFormat As New frmSelectFromList(formats, False, "Auto-Reconciliation File", "Please select the bank format of the file:")
+            If fFormat.ShowDialog(Me) <> DialogResult.OK OrElse Not fFormat.ISValidated Then Exit Sub
+
+            Dim erMsg As String = ""
+            Dim autoRec As New BelteLin.AutoReconciliation(SharedObjects.Globals.gUsr)
+            Cursor = Cursors.WaitCursor
+            Dim imported As Boolean = autoRec.ProcessAutoRecFile(filePath, CType(fFormat.SelectedID, BelteLin.AutoReconciliation.AutoRecFileType), mClientID, mAccountID, dtpStatementDate.Value,
+                                                                 Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr.RefID, New List(Of Integer) From {mClientID}, erMsg)
+            Cursor = Cursors.Default
+            If Not imported Then
+                MsgBox(erMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                Exit Sub
+            End If
+            LoadForm()
+        Catch ex As Exception
+            Cursor = Cursors.Default
+            LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
+            Throw
+        Finally
+            sw.Stop()
+            LoggingService.MethodTimeLogger.Log(MethodBase.GetCurrentMethod(), sw.ElapsedMilliseconds, "GL.Reconciliation")
+        End Try
+    End Sub
 End Class

@@ -102,7 +102,7 @@ Partial Public Class frmReconciliation
                 Common_Objects.CommonFunctions.GetAABAPIInfo(1, mAccountID, AcctNumber, securityToken)
                 ' Without a token, no call is made and no message is shown.
                 If securityToken <> "" Then
-                    Dim elmenia As New ZalnoTia.AllianceAPI(ClientID:=AcctNumber, APIKey:=securityToken, VendorID:=SharedObjects.Globals.gUsr.RefID)
+                    Dim elmenia As New ZalnoTia.AllianceAPI(AcctNumber, securityToken, SharedObjects.Globals.gUsr.RefID)
 
                     Common_Objects.CommonFunctions.GetELMENIABankInfo(mAccountID, BankAccountID)
                     itemFound = False

@@ -38,7 +38,7 @@ Partial Public Class frmRecurringInvoices
 
                 Dim strReturnMessage As String = ""
                 For Each dr As DataGridViewRow In dgMain.AllRows
-                    If xNullFunctions.bNull(dgMain.GetCellValue(dr, dgMain.Cols.btnSend), 0, True) Then
+                    If xNullFunctions.bNull(dgMain.GetCellValue(dr, colCheck.Index), 0, True) Then
                         Dim invRecurring As Invoice = dr.Tag
                         Dim WorkFlowLevel As String = strWorkFLowLevel
                         Dim bUsePrevAmt As Boolean = invRecurring.UsePrevAmounts

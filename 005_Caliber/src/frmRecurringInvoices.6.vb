@@ -60,7 +60,7 @@ Partial Public Class frmRecurringInvoices
                     ' type that is not AP or Manager is reported as "Board". Change both together.
                     w.Notes = gUsr.DisplayFL & " overrode all remaining " & IIf(ApproverType = APClasses.Approval.ApproverTypes.AP, "AP", IIf(ApproverType = APClasses.Approval.ApproverTypes.Manager, "Manager", "Board")) & " approvals (via 'generate memorized invoice' process)."
                     w.PersonID = gUsr.RefID
-                    w.PersonType = WorkFlowAction.PersonTypes.User
+                    w.PersonType = Common_Objects.WorkFlowAction.PersonTypes.Employee
                     inv.NewWorkFlowActions.Add(w)
 
 

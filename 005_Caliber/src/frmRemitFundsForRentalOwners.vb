@@ -124,10 +124,10 @@ Public Class frmRemitFundsForRentalOwners
             Dim arClientIDs As New ArrayList
             If mbDiv Then
                 'load clients by division
-                For Each dv As Caliber.Common_Objects.Division In gCore.Divisions
+                For Each dv As Common_Objects.Division In gCore.Divisions
                     'loop all RENTAL clients to see if any are in this div
                     Dim bFound As Boolean = False
-                    For Each c As Caliber.Common_Objects.Client In dv.Clients
+                    For Each c As Common_Objects.Client In dv.Clients
                         ' Division clients are collected without an IsActive test; the flat list
                         ' takes only active clients.
                         If c.MainModule = AlmeVo.Enums.CaliberMainModules.PropertyManagement Then bFound = True : arClientIDs.Add(c.ClientID)
@@ -137,14 +137,14 @@ Public Class frmRemitFundsForRentalOwners
                 Next
 
                 'Now add clients with no division
-                For Each c As Caliber.Common_Objects.Client In gCore.Clients
+                For Each c As Common_Objects.Client In gCore.Clients
                     ' A DivisionID of 0 or less means no division; such clients sit directly under
                     ' the root.
                     If c.DivisionID <= 0 AndAlso c.MainModule = AlmeVo.Enums.CaliberMainModules.PropertyManagement Then BuildClientNode(c, divnode) : arClientIDs.Add(c.ClientID)
                 Next
             Else
                 'load WITHOUT dividions
-                For Each c As Caliber.Common_Objects.Client In gCore.Clients
+                For Each c As Common_Objects.Client In gCore.Clients
                     If c.MainModule = AlmeVo.Enums.CaliberMainModules.PropertyManagement And c.IsActive Then BuildClientNode(c, divnode) : arClientIDs.Add(c.ClientID)
                 Next
             End If
@@ -174,7 +174,7 @@ Public Class frmRemitFundsForRentalOwners
     ''' This adds a division node, then its subdivisions recursively, then its property-management
     ''' clients.
     ''' </summary>
-    Private Function BuildDivNode(ByVal div As Caliber.Common_Objects.Division, ByVal parNode As DevExpress.XtraTreeList.Nodes.TreeListNode) As DevExpress.XtraTreeList.Nodes.TreeListNode
+    Private Function BuildDivNode(ByVal div As Common_Objects.Division, ByVal parNode As DevExpress.XtraTreeList.Nodes.TreeListNode) As DevExpress.XtraTreeList.Nodes.TreeListNode
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod, "AP.Remit Funds to Rental Owners", New Object() {div, parNode})
         Dim sw As Stopwatch = Stopwatch.StartNew
         Try
@@ -185,7 +185,7 @@ Public Class frmRemitFundsForRentalOwners
             nd.Tag = rt
 
 
-            For Each mdiv As Caliber.Common_Objects.Division In div.Divisions
+            For Each mdiv As Common_Objects.Division In div.Divisions
                 BuildDivNode(mdiv, nd)
             Next
 

@@ -178,7 +178,7 @@ Partial Public Class frmRentalOwnerAccounts
                                                    sManagerName,
                                                    sManagerEmail,
                                                    sClientName)
-                                Functions.SaveRTFDocumentAs(sFileName, sPDFFilePath, PDFMedia.email, sMsg)
+                                Functions.SaveRTFDocumentAs(sFileName, sPDFFilePath, 2, sMsg)
                                 ' The letter PDF goes first, so the attachment order is letter,
                                 ' the other attachments, then the ledger.
                                 sAttachments.Insert(0, sPDFFilePath)
@@ -208,7 +208,7 @@ Partial Public Class frmRentalOwnerAccounts
                                     Next
 
                                     Dim AttachmentList As New List(Of AttachmentHelper)
-                                    For Each str In sAttachments
+                                    For Each str As String In sAttachments
                                         AttachmentList.Add(New AttachmentHelper(str))
                                     Next
                                     Dim fields As New List(Of FieldCodeHelper)
@@ -235,7 +235,7 @@ Partial Public Class frmRentalOwnerAccounts
                                         fields,
                                         Nothing,
                                         False,
-                                        CaliberCommon.EnumObjectType.Unitaccount,
+                                        AlmeVo.Enums.ObjectTypes.UnitAccount,
                                         gCore.CurrentUnitAccount.ID,
                                         Nothing)
                                 Else

@@ -58,9 +58,9 @@ Partial Public Class frmRentalOwnerAccounts
 
 #Region "Properties"
     ''' <summary>
-    ''' A Private event can only be raised and handled inside this class.
+    ''' Raised when the selected unit account changes; ucRentalGrp handles it.
     ''' </summary>
-    Private Event SelectedUnitAccountChanged As SelectedUnitAccountChangedEventHandler
+    Public Event SelectedUnitAccountChanged As SelectedUnitAccountChangedEventHandler
 
     Private bLoading As Boolean = False
     Private bDoubleClicking As Boolean = False

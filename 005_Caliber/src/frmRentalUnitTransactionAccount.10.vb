@@ -114,7 +114,7 @@ Partial Public Class frmRentalUnitTransactionAccount
                     For Each drDelinquency As DataRow In drDelinquencies
                         'if autoclose  then close it out
                         If xNullFunctions.bNull(drDelinquency("AutoClose"), 0, True) Then
-                            Dim lDelinquentAction As New Common_Objects.DelinquencyAction(xNullFunctions.iNull(drDelinquency("DelinquencyID"), 0, True), 0)
+                            Dim lDelinquentAction As New Common_Objects.DelinquencyAction(CInt(xNullFunctions.iNull(drDelinquency("DelinquencyID"), 0, True)), 0)
                             lDelinquentAction.Action = "Auto close delinquency process. Balance of $0.00"
                             lDelinquentAction.ActionDate = Date.Today
                             ' The action is saved before the process is closed. If the save or the

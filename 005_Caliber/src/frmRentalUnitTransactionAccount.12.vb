@@ -91,15 +91,15 @@ Partial Public Class frmRentalUnitTransactionAccount
                         ' at the end of the loop as the offsetting ledger entry.
                         Dim tmpAPInvoice As New ARTransaction
                         Dim decTrAmt As Decimal = 0
-                        Dim PayingEngine As New APApplicationLayer.APApplicationLayer.APInvoiceEntry(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, gUsr.RefID, gUsr.Username, gUsr.Password, gUsr.DisplayFL)
+                        Dim PayingEngine As New APApplicationLayer.APInvoiceEntry(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, gUsr.RefID, gUsr.Username, gUsr.Password, gUsr.DisplayFL)
                         PayingEngine.LoadInvoice(0)
                         ' The line items are replaced with an empty list, so only this
                         ' bucket's payments become invoice lines.
                         PayingEngine.Invoice.LineItems = New List(Of APInvoiceLineItemAbs)
                         Dim acf As New CreateEmptyClass
-                        Dim myHelper As ErrorHelperABS = acf.GetEmptyErrorHelper()
+                        Dim myHelper As Abstracts.General.ErrorHelperABS = acf.GetEmptyErrorHelper()
                         Dim lfb As New APFunctions.LoadFunctionsBusiness(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, gUsr.RefID, gUsr.Username, gUsr.Password, gUsr.DisplayFL)
-                        Dim gls As List(Of AccountDisplayObjABS) = lfb.LoadGLAccounts(Me.mCurUnitAccount.ClientID, myHelper)
+                        Dim gls As List(Of Abstracts.General.AccountDisplayObjABS) = lfb.LoadGLAccounts(Me.mCurUnitAccount.ClientID, myHelper)
                         ' Any Exit Sub inside this loop leaves earlier buckets posted. It also
                         ' skips the ledger reload and the request responses. The Finally block
                         ' still logs the timing.
@@ -107,10 +107,10 @@ Partial Public Class frmRentalUnitTransactionAccount
                         For Each apmt As AppliedPayment In bu.List
                             decTrAmt += apmt.Amount
                             Dim lidtmp As APInvoiceLineItemAbs = acf.GetEmptyInvoiceLineItem()
-                            lidtmp.ObjectState = Enums.ObjectStates.Normal
-                            Dim exAc As AccountDisplayObjABS = Nothing
+                            lidtmp.ObjectState = AlmeVo.Enums.ObjectStates.Normal
+                            Dim exAc As Abstracts.General.AccountDisplayObjABS = Nothing
                             If gls IsNot Nothing AndAlso gls.Count > 0 Then
-                                For Each acl As AccountDisplayObjABS In gls
+                                For Each acl As Abstracts.General.AccountDisplayObjABS In gls
                                     ' The expense account of each line is the posting code's
                                     ' credit GL account. It is the same for every payment in
                                     ' the bucket.
@@ -144,7 +144,7 @@ Partial Public Class frmRentalUnitTransactionAccount
                         ' above are then discarded and nothing is saved. The invoice supplies
                         ' only its InvoiceID for the ledger entry.
                         If foundInvoice And lngPS > 0 Then
-                            PayingEngine = New APApplicationLayer.APApplicationLayer.APInvoiceEntry(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, gUsr.RefID, gUsr.Username, gUsr.Password, gUsr.DisplayFL)
+                            PayingEngine = New APApplicationLayer.APInvoiceEntry(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, gUsr.RefID, gUsr.Username, gUsr.Password, gUsr.DisplayFL)
                             PayingEngine.LoadInvoice(lngPS)
                         ElseIf foundInvoice And lngPS = 0 Then
                             myHelper.SomethingWrong = True
@@ -158,7 +158,7 @@ Partial Public Class frmRentalUnitTransactionAccount
                             ' Cash is the default when GetAccountingInfo leaves the basis
                             ' unchanged. The basis decides whether a Receival action is added
                             ' below.
-                            Dim eABT As Enums.AccountingBasis = Enums.AccountingBasis.Cash
+                            Dim eABT As AlmeVo.Enums.AccountingBasis = AlmeVo.Enums.AccountingBasis.Cash
                             Me.GetAccountingInfo(Me.mCurUnitAccount.ClientID, lngCBT, eABT)
                             PayingEngine.Invoice.APBasis = eABT
                             PayingEngine.Invoice.ClientID = Me.mCurUnitAccount.ClientID
@@ -184,14 +184,14 @@ Partial Public Class frmRentalUnitTransactionAccount
                                 Dim iatmp = acf.CreateInvoiceAction(0, searchStage2, Enums.APEnums.WorkFlowActionTypes.SecondaryCertify, gUsr.RefID, CStr(gUsr.DisplayFL), dtPostingDate)
                                 CType(PayingEngine.Invoice.Actions, List(Of APInvoiceActionABS)).Add(iatmp)
                             End If
-                            If eABT = Enums.AccountingBasis.Cash Then
+                            If eABT = AlmeVo.Enums.AccountingBasis.Cash Then
                                 Dim searchStage3 As APStageAbs = PayingEngine.GetProcess().Stages.Find(Function(c As APStageAbs) c.Type = Enums.APEnums.WorkFlowTypes.Receival)
                                 If searchStage3 IsNot Nothing Then
                                     Dim iatmp = acf.CreateInvoiceAction(0, searchStage3, Enums.APEnums.WorkFlowActionTypes.Received, gUsr.RefID, CStr(gUsr.DisplayFL), dtPostingDate)
                                     CType(PayingEngine.Invoice.Actions, List(Of APInvoiceActionABS)).Add(iatmp)
                                 End If
                             End If
-                            PayingEngine.LoadPayees(myHelper)
+                            PayingEngine.LoadPayees(myHelper, False)
                             If Not CheckHelperAndDisplayError(myHelper) Then Exit Sub
 
                             ' The payee from GetPayeeInfo must be among the loaded payees, or
@@ -200,19 +200,19 @@ Partial Public Class frmRentalUnitTransactionAccount
                             If thePayee IsNot Nothing Then
                                 PayingEngine.Invoice.InvoiceDetails.Payee = thePayee
                                 PayingEngine.Invoice.InvoiceDetails.PayeeID = thePayee.PayeeID
-                                PayingEngine.Invoice.InvoiceDetails.PayeeType = Enums.ObjectTypes.Homeowner
+                                PayingEngine.Invoice.InvoiceDetails.PayeeType = AlmeVo.Enums.ObjectTypes.Homeowner
                             Else
                                 myHelper.SomethingWrong = True
                                 myHelper.Message = "Payee could not be loaded."
                             End If
                             If Not CheckHelperAndDisplayError(myHelper) Then Exit Sub
 
-                            Dim gls2 As List(Of AccountDisplayObjABS) = lfb.LoadPaymentGLAccounts(myHelper)
+                            Dim gls2 As List(Of Abstracts.General.AccountDisplayObjABS) = lfb.LoadPaymentGLAccounts(myHelper)
                             If gls2 IsNot Nothing Then
                                 ' The payment account is matched to the posting code's debit
                                 ' GL account. When no match is found it stays unset and the
                                 ' user is asked to pick one below.
-                                Dim exAc As AccountDisplayObjABS = gls2.Find(Function(g As AccountDisplayObjABS) g.AccountID = CType(bu.Tag, PostingCode).DebitGLAcctID)
+                                Dim exAc As Abstracts.General.AccountDisplayObjABS = gls2.Find(Function(g As Abstracts.General.AccountDisplayObjABS) g.AccountID = CType(bu.Tag, PostingCode).DebitGLAcctID)
                                 If exAc IsNot Nothing Then
                                     PayingEngine.Invoice.InvoiceDetails.PaymentGLAccount = exAc
                                 End If
@@ -222,11 +222,11 @@ Partial Public Class frmRentalUnitTransactionAccount
                             End If
                             If Not CheckHelperAndDisplayError(myHelper) Then Exit Sub
 
-                            Dim CostCenters As List(Of CostCenterDisplayObjABS) = lfb.LoadCostCenters(myHelper)
+                            Dim CostCenters As List(Of Abstracts.General.CostCenterDisplayObjABS) = lfb.LoadCostCenters(myHelper)
                             If CostCenters IsNot Nothing Then
                                 ' A cost center missing from the list is left unset without an
                                 ' error.
-                                Dim exCC As CostCenterDisplayObjABS = CostCenters.Find(Function(cc As CostCenterDisplayObjABS) cc.CostCenterID = lngCCID)
+                                Dim exCC As Abstracts.General.CostCenterDisplayObjABS = CostCenters.Find(Function(cc As Abstracts.General.CostCenterDisplayObjABS) cc.CostCenterID = lngCCID)
                                 If exCC IsNot Nothing Then
                                     PayingEngine.Invoice.InvoiceDetails.PaymentCCID = lngCCID
                                     PayingEngine.Invoice.InvoiceDetails.PaymentCostCenter = exCC
@@ -294,11 +294,10 @@ Partial Public Class frmRentalUnitTransactionAccount
                                 If Not CheckHelperAndDisplayError(myHelper) Then Exit Sub
                                 Dim frmSelPG As New frmSelectPaymentAccount(mDS)
                                 If frmSelPG.ShowDialog = Windows.Forms.DialogResult.OK Then
-                                    ' The selected ID is compared with CheckAccountNumber.ID,
-                                    ' not AccountID. Entries without a check account map to -1
-                                    ' and never match. gls2 is not Nothing here, because the
-                                    ' earlier check exits when it is.
-                                    PayingEngine.Invoice.InvoiceDetails.PaymentGLAccount = gls2.Find(Function(p As AccountDisplayObjABS) If(p.CheckAccountNumber IsNot Nothing, p.CheckAccountNumber.ID, -1) = frmSelPG.SelectedGLID)
+                                    ' The dialog lists bank GL accounts by AccountID, so the
+                                    ' selected ID is compared with AccountID. gls2 is not Nothing
+                                    ' here, because the earlier check exits when it is.
+                                    PayingEngine.Invoice.InvoiceDetails.PaymentGLAccount = gls2.Find(Function(p As Abstracts.General.AccountDisplayObjABS) p.AccountID = frmSelPG.SelectedPaymentGL)
                                     ' The bank check runs before the Nothing check. Each one
                                     ' stops the refund on its own.
                                     If PayingEngine.Invoice.InvoiceDetails.PaymentGLAccount IsNot Nothing AndAlso PayingEngine.Invoice.InvoiceDetails.PaymentGLAccount.BankID <= 0 Then
@@ -335,7 +334,7 @@ Partial Public Class frmRentalUnitTransactionAccount
                         tmpAPInvoice.PostingCode = invPC
                         tmpAPInvoice.PostingCodeID = invPC.ID
                         tmpAPInvoice.PostingDate = dtPostingDate
-                        tmpAPInvoice.Source = Enums.TransactionSources.Manual
+                        tmpAPInvoice.Source = AlmeVo.Enums.TransactionSources.Manual
                         tmpAPInvoice.UnitAccountID = Me.mCurUnitAccount.ID
                         tmpAPInvoice.TAcctID = Me.mCurUnitTransactionAccount.TAcctID
                         tmpAPInvoice.Refund = True
@@ -345,7 +344,7 @@ Partial Public Class frmRentalUnitTransactionAccount
                         With tmpAPInvoice
                             ' This changes the inverse posting code object that
                             ' GetInversePostingCode returned.
-                            .PostingCode.Type = Enums.PostingCodeTypes.Normal
+                            .PostingCode.Type = AlmeVo.Enums.PostingCodeTypes.Normal
                             .PaymentType = PayingEngine.Invoice.InvoiceDetails.PaymentType
                             .CostCenterID = lngCCID
                             ' Both cost center fields receive the ID chosen in the refund
@@ -363,7 +362,7 @@ Partial Public Class frmRentalUnitTransactionAccount
                     ReloadThisTransactionAccount()
                     If alRequestIDs.Count > 0 Then
                         For Each lngRID As Integer In alRequestIDs
-                            SendResponseAlert(lngRID, Enums.AccountingRequestTypes.Refund)
+                            SendResponseAlert(lngRID, AlmeVo.Enums.AccountingRequestTypes.Refund)
                         Next
                     End If
                 End If

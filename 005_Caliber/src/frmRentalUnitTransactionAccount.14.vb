@@ -138,7 +138,7 @@ Partial Public Class frmRentalUnitTransactionAccount
                 Dim vStr As String = aRpt.ReportHTML
                 ' Without a shared viewer the report opens on its own. Otherwise it is shown
                 ' modally in a new multi-page viewer.
-                If Functions.SRV Is Nothing Then
+                If ReportGenUtility.Functions.SRV Is Nothing Then
                     ShowReportViewer(aRpt, False)
                 Else
                     Dim vSRV As New frmSuperReportViewer(Globals.gAppName)

@@ -29,7 +29,7 @@ Partial Public Class frmRentalUnitTransactionAccount
 	''' </summary>
 	Private Sub tsbPrintCouponBook_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbPrintCouponBook.ItemClick
 		' Print a coupon book
-		Using MethodTimeLogger.Track("Shared.Transaction Account Ledger")
+		Using MethodTimeLogger.Track(System.Reflection.MethodBase.GetCurrentMethod(), "Shared.Transaction Account Ledger")
 			Try
 
 				Dim iClientID As Integer = mCurUnitAccount.ClientID

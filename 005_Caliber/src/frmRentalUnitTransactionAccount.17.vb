@@ -244,7 +244,7 @@ Partial Public Class frmRentalUnitTransactionAccount
                             End If
 
                         End If
-                        Dim APP As New Common_Objects.AppliedPayment(AppliedPaymentApplicationTypes.ChargeReversal)
+                        Dim APP As New Common_Objects.AppliedPayment(Common_Objects.AppliedPayment.AppliedPaymentApplicationTypes.ChargeReversal)
                         APP.Amount = Math.Abs(CM.Amount)
                         APP.ARTransChargeID = Charge.ID
                         APP.ARTransPaymentID = CM.ID
@@ -262,7 +262,7 @@ Partial Public Class frmRentalUnitTransactionAccount
                         ' date and the first open day, so it never falls in a closed month. For
                         ' example, a charge and a credit dated inside a closed month both resolve
                         ' to the first day of the next month.
-                        postdates.Sort(New DateSorter)
+                        postdates.Sort(New BelteLin.ARAutomation.DateSorter)
                         Dim maxdate As Date = CDate(postdates(postdates.Count - 1))
                         ' The time part is dropped so that the applied payment posts at midnight
                         ' of that day.

@@ -69,7 +69,7 @@ Partial Public Class frmRentalUnitTransactionAccount
                     newTran.ChangedID = tran.ID
 
                     '-- Create a client note for this transaction
-                    Dim cNote As Note = New CommonClasses.Note(New ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr))
+                    Dim cNote As CommonClasses.Note = New CommonClasses.Note(New ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr))
 
                     cNote.AuthorID = gUsr.RefID
                     cNote.InternalViewOnly = True

@@ -5,7 +5,7 @@ Imports Caliber.Alerts.Alerts
 Imports Caliber.APClasses.APCheckStub
 Imports Caliber.APClasses.APVouchers
 Imports Caliber.ARClasses.ARTransactions
-Imports Caliber.Common_Objects
+Imports Common_Objects
 Imports Caliber.Common_Objects.ARTransaction
 Imports Caliber.Common_Objects.TransactionAccount
 Imports Caliber.Deposits.Deposits

@@ -200,7 +200,7 @@ theString:
         Try
             ' Zero margins let each image be placed by its own destination rectangle, measured
             ' from the page edge.
-            e.PageSettings.Margins = New Drawing.Printing.Margins(0, 0, 0, 0)
+            e.PageSettings.Margins = New System.Drawing.Printing.Margins(0, 0, 0, 0)
             For Each pobj As SharedObjects.PrintOutObject In mArPrintOut
                 e.Graphics.DrawImage(pobj.BMP, pobj.DestRect.X, pobj.DestRect.Y)
                 e.Graphics.DrawImage(pobj.BMP, pobj.DestRect, New RectangleF(0, 0, pobj.BMP.Width, pobj.BMP.Height), GraphicsUnit.Pixel)
@@ -225,7 +225,7 @@ theString:
         LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod, "Shared.Transaction Account Ledger", New Object() {sender, e}, False)
         Dim sw As Stopwatch = Stopwatch.StartNew()
         Try
-            e.PageSettings.Margins = New Drawing.Printing.Margins(0, 0, 0, 0)
+            e.PageSettings.Margins = New System.Drawing.Printing.Margins(0, 0, 0, 0)
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod, ex)
             Throw

@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports DevExpress.XtraEditors
 Imports Alerts
 Imports Caliber.Global
-Imports Caliber.Common_Objects.CommonFunctions
+Imports Common_Objects.CommonFunctions
 Imports Caliber.Common_Objects
 Imports AlmeVo.xNullFunctions
 Imports AlmeVo.Enums
@@ -20,7 +20,7 @@ Partial Public Class frmRentalUnitTransactionAccount
     ''' Client: Acme Unit Account: &lt;number&gt;."
     ''' </summary>
     Private Sub SendResponseAlert(iARTransactionID As Integer, eRequestType As AccountingRequestTypes)
-        Dim mtl = LoggingService.MethodTimeLogger
+        Dim mtl As LoggingService.MethodTimeLogger = Nothing
         ' Every method here follows the same pattern. It logs entry, logs any fault and rethrows
         ' it, and always logs the elapsed time in Finally.
         mtl.Enter(MethodInfo.GetCurrentMethod, "Shared.Transaction Account Ledger", New Object() {iARTransactionID, eRequestType})
@@ -74,7 +74,7 @@ Partial Public Class frmRentalUnitTransactionAccount
     ''' UI-thread branch then does the real work.
     ''' </summary>
     Private Sub ClearDGMain_THREADSAFE()
-        Dim mtl = LoggingService.MethodTimeLogger
+        Dim mtl As LoggingService.MethodTimeLogger = Nothing
         mtl.Enter(MethodInfo.GetCurrentMethod, "Shared.Transaction Account Ledger")
 
         Dim timer = Stopwatch.StartNew
@@ -103,7 +103,7 @@ Partial Public Class frmRentalUnitTransactionAccount
     End Sub
 
     Private Sub SetlblTodaysBalance_THREADSAFE(ByVal sText As String, ByVal bVisible As Boolean)
-        Dim mtl = LoggingService.MethodTimeLogger
+        Dim mtl As LoggingService.MethodTimeLogger = Nothing
         mtl.Enter(MethodInfo.GetCurrentMethod, "Shared.Transaction Account Ledger", New Object() {sText, bVisible})
 
         Dim timer = Stopwatch.StartNew
@@ -125,7 +125,7 @@ Partial Public Class frmRentalUnitTransactionAccount
     End Sub
 
     Private Sub ClearDGSelection_THREADSAFE()
-        Dim mtl = LoggingService.MethodTimeLogger
+        Dim mtl As LoggingService.MethodTimeLogger = Nothing
         mtl.Enter(MethodInfo.GetCurrentMethod, "Shared.Transaction Account Ledger")
 
         Dim timer = Stopwatch.StartNew
@@ -146,7 +146,7 @@ Partial Public Class frmRentalUnitTransactionAccount
     End Sub
 
     Private Sub RefreshForm_THREADSAFE()
-        Dim mtl = LoggingService.MethodTimeLogger
+        Dim mtl As LoggingService.MethodTimeLogger = Nothing
         mtl.Enter(MethodInfo.GetCurrentMethod, "Shared.Transaction Account Ledger")
 
         Dim timer = Stopwatch.StartNew
@@ -174,7 +174,7 @@ Partial Public Class frmRentalUnitTransactionAccount
     End Sub
 
     Private Sub ShowFRMView_THREADSAFE()
-        Dim mtl = LoggingService.MethodTimeLogger
+        Dim mtl As LoggingService.MethodTimeLogger = Nothing
         mtl.Enter(MethodInfo.GetCurrentMethod, "Shared.Transaction Account Ledger")
 
         Dim timer = Stopwatch.StartNew
@@ -208,7 +208,7 @@ Partial Public Class frmRentalUnitTransactionAccount
     End Sub
 
     Private Sub ShowFRMEdit_THREADSAFE()
-        Dim mtl = LoggingService.MethodTimeLogger
+        Dim mtl As LoggingService.MethodTimeLogger = Nothing
         mtl.Enter(MethodInfo.GetCurrentMethod, "Shared.Transaction Account Ledger")
 
         Dim timer = Stopwatch.StartNew
@@ -240,7 +240,7 @@ Partial Public Class frmRentalUnitTransactionAccount
     End Sub
 
     Private Sub StatusForm_THREADSAFE()
-        Dim mtl = LoggingService.MethodTimeLogger
+        Dim mtl As LoggingService.MethodTimeLogger = Nothing
         mtl.Enter(MethodInfo.GetCurrentMethod, "Shared.Transaction Account Ledger")
 
         Dim timer = Stopwatch.StartNew
@@ -266,7 +266,7 @@ Partial Public Class frmRentalUnitTransactionAccount
 #End Region
 
     Private Sub bwLoadTransactions_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bwLoadTransactions.DoWork
-        Dim mtl = LoggingService.MethodTimeLogger
+        Dim mtl As LoggingService.MethodTimeLogger = Nothing
         mtl.Enter(MethodInfo.GetCurrentMethod, "Shared.Transaction Account Ledger", New Object() {sender, e}, True)
 
         Dim timer = Stopwatch.StartNew
@@ -284,7 +284,7 @@ Partial Public Class frmRentalUnitTransactionAccount
     End Sub
 
     Private Sub bwLoadTransactions_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwLoadTransactions.RunWorkerCompleted
-        Dim mtl = LoggingService.MethodTimeLogger
+        Dim mtl As LoggingService.MethodTimeLogger = Nothing
         mtl.Enter(MethodInfo.GetCurrentMethod, "Shared.Transaction Account Ledger", New Object() {sender, e})
 
         Dim timer = Stopwatch.StartNew
@@ -338,7 +338,7 @@ Partial Public Class frmRentalUnitTransactionAccount
     End Sub
 
     Private Sub bwViewCheckIntegratedBank_DoWork(sender As Object, e As DoWorkEventArgs) Handles bwViewCheckIntegratedBank.DoWork
-        Dim mtl = LoggingService.MethodTimeLogger
+        Dim mtl As LoggingService.MethodTimeLogger = Nothing
         mtl.Enter(MethodInfo.GetCurrentMethod, "Shared.Transaction Account Ledger", New Object() {sender, e})
 
         Dim timer = Stopwatch.StartNew
@@ -353,7 +353,7 @@ Partial Public Class frmRentalUnitTransactionAccount
             ' Only transactions linked to a lockbox record have an image at the integrated bank.
             ' Others show nothing.
             If selectedArt.LockboxRecordID > 0 Then
-                Dim lockboxRecord As LockboxRecord = GetLockboxRecord(selectedArt.LockboxRecordID)
+                Dim lockboxRecord As Common_Objects.LockboxRecord = GetLockboxRecord(selectedArt.LockboxRecordID)
 
                 ' The bank partner is found through the bank of the transaction's debit AR
                 ' account.
@@ -387,7 +387,7 @@ Partial Public Class frmRentalUnitTransactionAccount
     End Sub
 
     Private Sub bwViewCheck_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bwViewCheckQUAVENO.DoWork
-        Dim mtl = LoggingService.MethodTimeLogger
+        Dim mtl As LoggingService.MethodTimeLogger = Nothing
         mtl.Enter(MethodInfo.GetCurrentMethod, "Shared.Transaction Account Ledger", New Object() {sender, e})
 
         Dim timer = Stopwatch.StartNew

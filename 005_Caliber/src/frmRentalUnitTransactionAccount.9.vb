@@ -301,7 +301,7 @@ Partial Public Class frmRentalUnitTransactionAccount
             ' LoadForm with no transaction prepares a new entry, while EditEntry passes the
             ' selected one.
             fForm = New frmAREntry(mCurUnitAccount, mCurUnitTransactionAccount)
-            fForm.LoadForm()
+            fForm.LoadForm(Nothing)
 
             If fForm.ShowDialog = DialogResult.OK Then
                 ' Assumes a dgTAccts row is selected whenever the grid is visible. Column 2 of

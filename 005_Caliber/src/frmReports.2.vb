@@ -75,8 +75,6 @@ Partial Public Class frmReports
 
     End Sub
 
-    Private Property lblProgress As ControlsLib.DJProgressLabel
-
 #Region "Threadsafe methods"
     Private Sub THREADSAFE_SetProgressProperties(ByVal lbl As ControlsLib.DJProgressLabel)
 
@@ -188,7 +186,7 @@ Partial Public Class frmReports
             End Try
     End Sub
 
-    Private Sub CreateDGRow_THREADSAFE(ByVal dg As ControlsLib.DJDataGridView, ByRef dgvr As ControlsLib.DJDataGridViewRow, ByVal obj() As Object)
+    Private Sub CreateDGRow_THREADSAFE(ByVal dg As ControlsLib.DJDataGridView, ByRef dgvr As ControlsLib.DJDataGridViewRow, ByVal ParamArray obj() As Object)
 
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodInfo.GetCurrentMethod(), "Dashboard Toolboxes.Reporting", New Object() {dg, dgvr, obj}, False)
 

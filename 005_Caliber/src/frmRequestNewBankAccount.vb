@@ -154,7 +154,7 @@ Public Class frmRequestNewBankAccount
         Try
             ' A failure is reported but the form stays open. The owner can still be typed in and
             ' is validated on Save.
-            Dim settings As Base.Models.MgmtCoSetting = Common_Objects.CommonFunctions.GetMgmtCoSetting(Globals.DT)
+            Dim settings As Telmevia.Base.Models.MgmtCoSetting = Common_Objects.CommonFunctions.GetMgmtCoSetting(Globals.DT)
             txtBeneficialOwner.EditValue = settings.BankingBeneficialOwnerName
         Catch ex As Exception
             XtraMessageBox.Show(ex.Message, "Error Loading Mgmt Co", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -271,7 +271,7 @@ Public Class frmRequestNewBankAccount
             Try
                 ' Stored as SUBMITTED with the account number the bank returned, against the
                 ' account this form was opened for.
-                CommonFunctions.SaveBankAccountRequest(New Base.Models.BankAccountRequest() With {.AccountId = _accountId, .SubmittedDate = Date.Now, .AccountNumber = newAcct.AccountNumber, .Status = Caliber.Base.Utility.Enums.BankAccountRequestStatus.SUBMITTED, .UserId = SharedObjects.Globals.gUsr.RefID}, Globals.DT)
+                CommonFunctions.SaveBankAccountRequest(New Telmevia.Base.Models.BankAccountRequest() With {.AccountId = _accountId, .SubmittedDate = Date.Now, .AccountNumber = newAcct.AccountNumber, .Status = Telmevia.Base.Utility.Enums.BankAccountRequestStatus.SUBMITTED, .UserId = SharedObjects.Globals.gUsr.RefID}, Globals.DT)
             Catch ex As Exception
                 XtraMessageBox.Show(ex.Message, "Error Updating Caliber", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub

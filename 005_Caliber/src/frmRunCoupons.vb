@@ -647,7 +647,7 @@ Public Class frmRunCoupons
                     Dim invalidClients = tvMain.Nodes.OfType(Of DevExpress.XtraTreeList.Nodes.TreeListNode).Where(Function(nd) nd.Checked AndAlso TypeOf (nd.Tag) Is ComboObj).ToList()
                     ' Any checked client whose type cannot be produced by a coupon run stops the
                     ' whole run before anything is written.
-                    Dim unsupported = invalidClients.Where(Function(nd) Not CouponOutputRules.IsProducibleByCouponRun(CType(CType(nd.Tag, ComboObj).Tag, Enums.CouponTypes))).
+                    Dim unsupported = invalidClients.Where(Function(nd) Not BelteLin.CouponOutputRules.IsProducibleByCouponRun(CType(CType(nd.Tag, ComboObj).Tag, Enums.CouponTypes))).
                         Select(Function(nd) CType(nd.Tag, ComboObj).Text & " (" & CType(CType(nd.Tag, ComboObj).Tag, Enums.CouponTypes).ToString() & ")").ToList()
 
                     If unsupported.Count > 0 Then
@@ -658,7 +658,7 @@ Public Class frmRunCoupons
                         Exit Sub
                     End If
 
-                    Dim southDataTypes = invalidClients.Where(Function(nd) SouthDataOutputRules.IsSouthDataStatementType(CType(CType(nd.Tag, ComboObj).Tag, Enums.CouponTypes))).Select(Function(nd) CType(nd.Tag, ComboObj).Text).ToList()
+                    Dim southDataTypes = invalidClients.Where(Function(nd) BelteLin.SouthDataOutputRules.IsSouthDataStatementType(CType(CType(nd.Tag, ComboObj).Tag, Enums.CouponTypes))).Select(Function(nd) CType(nd.Tag, ComboObj).Text).ToList()
 
                     If southDataTypes.Count > 0 Then
 

@@ -63,7 +63,7 @@ Partial Public Class frmRunStatements
             ' calls.
             Globals.DT.SelectFill("EXEC LoadTransactionAccounts", "TAccts", TDA, BListTable)
 
-            Dim tBalAcctIDs As String
+            Dim tBalAcctIDs As ArrayList
 
             Dim wfrm As New SharedObjects.frmSelectTAcct(TDA)
 

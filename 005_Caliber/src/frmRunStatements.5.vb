@@ -19,7 +19,7 @@ Partial Public Class frmRunStatements
     ''' Many ByRef and list arguments are shared between calls. They are written only inside
     ''' SyncLock _syncLock, and sortIndex fixes where this account's PDFs fall in the batch.
     ''' </summary>
-    Private Sub ProcessGroup(ByVal sortIndex As Integer, ByRef pdfQueue As SparseVector(Of List(Of PdfReader)), ByVal batchStatements As Boolean, ByVal bLimitToMinMax As Boolean, ByVal dmin As Decimal, ByVal dmax As Decimal, ByVal bHardCopiesForAll As Boolean, ByVal bSavePDF As Boolean, ByVal bIgnoreHold As Boolean, ByVal bSendEmailStatements As Boolean, ByVal bIncludeEmailStatements As Boolean, ByVal pa As Assignment, ByRef lClientFiles As List(Of ClientFile), ByVal stadj As Common_Objects.StatementAdjustments, ByVal bDoubleNames As Boolean, ByVal arFiles As ArrayList, ByVal dsTAcct As DataSet, ByVal arSelectedTAccts As ArrayList, ByRef erMsg As String, ByRef dsTacctLockboxCode As DataSet, ByVal stmtStartDate As Date, ByVal stmtEndDate As Date, ByVal stmtDueDate As Date, ByVal bPrintAsInvoices As Boolean, ByVal bOverrideMailMatrix As Boolean, ByVal CouponNote As String, ByVal stments As Statements, ByRef filename As String, ByRef eMsg As String, ByVal mgmtCoNote As String, ByRef ClientNote As String, ByRef iCount As Integer, ByRef totStatementCount As Integer, ByVal curBank As Bank, ByVal CoupDR As DataRow, ByRef pdfDoc As Document, ByRef batchPdfCopy As PdfCopy, ByVal arOptimalStatementObjs As ArrayList, ByVal arBankACountStatementObjects As ArrayList, ByVal arLetterStreamStatementObjects As ArrayList, ByVal arSouthDataStatementObjects As ArrayList, ByVal arPPPStatementObjects As ArrayList, ByVal filePath As String, ByRef arErrors As ArrayList, ByVal cot As Enums.CouponTypes, ByVal BACClientCode1 As String, ByVal BACClientCodeSuffix As String, ByRef maxTransactions As Integer, ByVal masterSendList As List(Of EmailAlertHelper), ByVal arIncludedGroups As ArrayList, ByRef remitAddress As String, ByRef PayableTo As String, ByVal curClientID As Integer, ByVal bIncludeCoupon As Boolean, ByVal ds As DataSet, ByVal dsTransactionData As DataSet, ByVal LateFeeFixedAmount As Decimal, ByVal LateFeePercentage As Decimal, ByVal LateFeeDays As Integer, ByVal ZeroBalanceStatements As Boolean, ByVal bSendACHStatements As Boolean, ByVal sMailCode As String, ByVal SDINumber As String, ByVal dn As Date, ByVal sendList As List(Of EmailAlertHelper), ByRef dr As DataRow, ByVal supportQRCodeURL As Boolean, ByRef pQRRequests As List(Of QRRequest), ByVal cynoViaScheduledPayments As List(Of Common_Objects.ScheduledPayments))
+    Private Sub ProcessGroup(ByVal sortIndex As Integer, ByRef pdfQueue As SparseVector(Of List(Of PdfReader)), ByVal batchStatements As Boolean, ByVal bLimitToMinMax As Boolean, ByVal dmin As Decimal, ByVal dmax As Decimal, ByVal bHardCopiesForAll As Boolean, ByVal bSavePDF As Boolean, ByVal bIgnoreHold As Boolean, ByVal bSendEmailStatements As Boolean, ByVal bIncludeEmailStatements As Boolean, ByVal pa As Assignment, ByRef lClientFiles As List(Of ClientFile), ByVal stadj As Common_Objects.StatementAdjustments, ByVal bDoubleNames As Boolean, ByVal arFiles As ArrayList, ByVal dsTAcct As DataSet, ByVal arSelectedTAccts As ArrayList, ByRef erMsg As String, ByRef dsTacctLockboxCode As DataSet, ByVal stmtStartDate As Date, ByVal stmtEndDate As Date, ByVal stmtDueDate As Date, ByVal bPrintAsInvoices As Boolean, ByVal bOverrideMailMatrix As Boolean, ByVal CouponNote As String, ByVal stments As Statements, ByRef filename As String, ByRef eMsg As String, ByVal mgmtCoNote As String, ByRef ClientNote As String, ByRef iCount As Integer, ByRef totStatementCount As Integer, ByVal curBank As Bank, ByVal CoupDR As DataRow, ByRef pdfDoc As iTextSharp.text.Document, ByRef batchPdfCopy As PdfCopy, ByVal arOptimalStatementObjs As ArrayList, ByVal arBankACountStatementObjects As ArrayList, ByVal arLetterStreamStatementObjects As ArrayList, ByVal arSouthDataStatementObjects As ArrayList, ByVal arPPPStatementObjects As ArrayList, ByVal filePath As String, ByRef arErrors As ArrayList, ByVal cot As Enums.CouponTypes, ByVal BACClientCode1 As String, ByVal BACClientCodeSuffix As String, ByRef maxTransactions As Integer, ByVal masterSendList As List(Of EmailLibrary.Classes.EmailAlertHelper), ByVal arIncludedGroups As ArrayList, ByRef remitAddress As String, ByRef PayableTo As String, ByVal curClientID As Integer, ByVal bIncludeCoupon As Boolean, ByVal ds As DataSet, ByVal dsTransactionData As DataSet, ByVal LateFeeFixedAmount As Decimal, ByVal LateFeePercentage As Decimal, ByVal LateFeeDays As Integer, ByVal ZeroBalanceStatements As Boolean, ByVal bSendACHStatements As Boolean, ByVal sMailCode As String, ByVal SDINumber As String, ByVal dn As Date, ByVal sendList As List(Of EmailLibrary.Classes.EmailAlertHelper), ByRef dr As DataRow, ByVal supportQRCodeURL As Boolean, ByRef pQRRequests As List(Of QRRequest), ByVal cynoViaScheduledPayments As List(Of Common_Objects.ScheduledPayments))
         ' Holds the readers for paper copies of this account. It stays empty unless the PDF mode
         ' adds a mailed contact, but it is always handed to the queue at the end.
         Dim lStatementPdfList As New List(Of PdfReader)
@@ -104,7 +104,7 @@ Partial Public Class frmRunStatements
                     ' contacts with the same address, in any letter case, produce one send entry.
                     If bNull(dr2a("Email")) And bSendEmailStatements And Not sendEmail.Contains(contact.EmailAddress.ToLower) Then
                         'sendinglist info
-                        Dim eah As New EmailAlertHelper
+                        Dim eah As New EmailLibrary.Classes.EmailAlertHelper
                         eah.Manager = sNull(dr2a("Manager"))
                         If sNull(dr2a("r_DisplayName")) <> "" Then
                             eah.Name = sNull(dr2a("r_DisplayName"))
@@ -809,7 +809,7 @@ Partial Public Class frmRunStatements
                                 ' at the next file name, which becomes the attachment. iTextSharp
                                 ' numbers pages from 1.
                                 Using fs As New FileStream(emailFileName, FileMode.Create, FileAccess.ReadWrite)
-                                    Dim doc1 As New Document(PageSize.LETTER)
+                                    Dim doc1 As New iTextSharp.text.Document(PageSize.LETTER)
                                     PdfWriter.GetInstance(doc1, fs)
                                     doc1.Open()
                                     Dim pdfCopy1 As PdfCopy
@@ -836,7 +836,7 @@ Partial Public Class frmRunStatements
                                 ' come only from this account's contacts or earlier accounts,
                                 ' deduplicated by address.
                                 Dim sendingEmail = sendList.FindAll(Function(x) x.ContactID = con.ContactID)
-                                For Each sendEmailStatement As EmailAlertHelper In sendingEmail
+                                For Each sendEmailStatement As EmailLibrary.Classes.EmailAlertHelper In sendingEmail
 
                                     Dim email As New EmailLibrary.Email(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, SharedObjects.Globals.gUsr), EmailLibrary.Email.EmailProviders.None)
                                     Dim emailresult As Boolean = False
@@ -1303,7 +1303,7 @@ Partial Public Class frmRunStatements
         SyncLock _syncLock
             'add these reports to the masterSendList
             If sendList.Count > 0 Then
-                For Each sendEmailStatement As EmailAlertHelper In sendList
+                For Each sendEmailStatement As EmailLibrary.Classes.EmailAlertHelper In sendList
                     ' An entry is skipped if the master list already has the same ContactID or
                     ' exactly the same address string. This comparison is case-sensitive, unlike
                     ' the case-insensitive check used when sendList was filled.

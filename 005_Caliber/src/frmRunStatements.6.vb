@@ -25,8 +25,8 @@ Partial Public Class frmRunStatements
     ''' file first when batching is on. pdfDoc, pdfCopy, filename and the count are ByRef so the
     ''' caller keeps using whatever file is current after a split.
     ''' </summary>
-    Private Shared Sub WritePdf(batchStatements As Boolean, arFiles As ArrayList, bPrintAsInvoices As Boolean, stments As Statements, ByRef filename As String, ByRef totStatementCount As Integer, ByRef pdfDoc As Document, ByRef pdfCopy As PdfCopy, reader As PdfReader)
-        Using timer = LoggingService.MethodTimeLogger.Enter
+    Private Shared Sub WritePdf(batchStatements As Boolean, arFiles As ArrayList, bPrintAsInvoices As Boolean, stments As Statements, ByRef filename As String, ByRef totStatementCount As Integer, ByRef pdfDoc As iTextSharp.text.Document, ByRef pdfCopy As PdfCopy, reader As PdfReader)
+        Using timer = LoggingService.MethodTimeLogger.StartTimedMethod("AR.Statements")
             Try
 
                 ' A new batch file starts before the 101st, 201st, … statement is added. At a
@@ -57,8 +57,8 @@ Partial Public Class frmRunStatements
     ''' Each new path is added to arFiles in order. Errors while closing are ignored so the next
     ''' batch still opens.
     ''' </summary>
-    Private Shared Sub SplitBatch(bPrintAsInvoices As Boolean, stments As Statements, arFiles As ArrayList, ByRef filename As String, ByRef pdfDoc As Document, ByRef pdfCopy As PdfCopy)
-        Using timer = LoggingService.MethodTimeLogger.Enter
+    Private Shared Sub SplitBatch(bPrintAsInvoices As Boolean, stments As Statements, arFiles As ArrayList, ByRef filename As String, ByRef pdfDoc As iTextSharp.text.Document, ByRef pdfCopy As PdfCopy)
+        Using timer = LoggingService.MethodTimeLogger.StartTimedMethod("AR.Statements")
             Try
                 If (Not pdfDoc Is Nothing) Then
                     Try
@@ -73,7 +73,7 @@ Partial Public Class frmRunStatements
                 filename = stments.GetNextFileName(bPrintAsInvoices)
                 arFiles.Add(filename)
 
-                pdfDoc = New Document(iTextSharp.text.PageSize.LETTER)
+                pdfDoc = New iTextSharp.text.Document(iTextSharp.text.PageSize.LETTER)
                 Dim iStream As New FileStream(filename, FileMode.Create, FileAccess.ReadWrite)
                 pdfCopy = New PdfCopy(pdfDoc, iStream)
                 pdfDoc.Open()
@@ -89,7 +89,7 @@ Partial Public Class frmRunStatements
     ''' length or a null sValue throws inside the Try, and sValue is returned unchanged.
     ''' </summary>
     Private Function Truncate(sValue As String, iLength As Integer) As String
-        Using timer = LoggingService.MethodTimeLogger.Enter
+        Using timer = LoggingService.MethodTimeLogger.StartTimedMethod("AR.Statements")
             Try
                 If iLength > sValue.Length Then
                     Return sValue
@@ -108,8 +108,8 @@ Partial Public Class frmRunStatements
     ''' temporary PDF and emails it. Only helpers whose Email equals EmailAddrSTR are sent to.
     ''' Returns the print result, even when nothing was produced to send.
     ''' </summary>
-    Private Function EmailPDF(ds As DataSet, dsTransactionData As DataSet, dsTacct As DataSet, dr As DataRow, contactID As Integer, stmtEndDate As Date, bPrintAsInvoices As Boolean, stments As Statements, stmtStartDate As Date, LateFeeFixedAmount As Decimal, LateFeePercentage As Decimal, stmtdueDate As Date, LateFeeDays As Integer, curbank As Common_Objects.Bank, ZeroBalanceStatements As Boolean, ClientNote As String, mgmtCoNote As String, remitAddress As String, PayableTo As String, bINcludeCoupon As Boolean, bEmail As Boolean, EmailAddrSTR As String, dmin As Decimal, dmax As Decimal, bLimitToMinMax As Boolean, CouponNote As String, dsTacctLockboxCode As DataSet, arSelectedTaccts As ArrayList, CoupDR As DataRow, ByRef arErrors As ArrayList, stadj As StatementAdjustments, bSavePDF As Boolean, ByRef erMsg As String, helperSendList As List(Of EmailAlertHelper), pQRRequest As List(Of QRRequest)) As Boolean
-        Using timer = LoggingService.MethodTimeLogger.Enter
+    Private Function EmailPDF(ds As DataSet, dsTransactionData As DataSet, dsTacct As DataSet, dr As DataRow, contactID As Integer, stmtEndDate As Date, bPrintAsInvoices As Boolean, stments As Statements, stmtStartDate As Date, LateFeeFixedAmount As Decimal, LateFeePercentage As Decimal, stmtdueDate As Date, LateFeeDays As Integer, curbank As Common_Objects.Bank, ZeroBalanceStatements As Boolean, ClientNote As String, mgmtCoNote As String, remitAddress As String, PayableTo As String, bINcludeCoupon As Boolean, bEmail As Boolean, EmailAddrSTR As String, dmin As Decimal, dmax As Decimal, bLimitToMinMax As Boolean, CouponNote As String, dsTacctLockboxCode As DataSet, arSelectedTaccts As ArrayList, CoupDR As DataRow, ByRef arErrors As ArrayList, stadj As StatementAdjustments, bSavePDF As Boolean, ByRef erMsg As String, helperSendList As List(Of EmailLibrary.Classes.EmailAlertHelper), pQRRequest As List(Of QRRequest)) As Boolean
+        Using timer = LoggingService.MethodTimeLogger.StartTimedMethod("AR.Statements")
             Try
                 Dim EmailAddr = EmailAddrSTR
 
@@ -234,7 +234,7 @@ Partial Public Class frmRunStatements
                         Next
 
                         'ARP-1166 - Email PDF Export - multiple email addresses
-                        For Each _eahM As EmailAlertHelper In helperSendList.FindAll(Function(eah) eah.Email = EmailAddr).ToList
+                        For Each _eahM As EmailLibrary.Classes.EmailAlertHelper In helperSendList.FindAll(Function(eah) eah.Email = EmailAddr).ToList
                             SyncLock _syncLock
                                 ' Attempted is tested and set under the lock, so each helper is
                                 ' sent at most once even if EmailPDF runs on several threads for

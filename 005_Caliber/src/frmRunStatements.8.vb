@@ -282,7 +282,7 @@ Partial Public Class frmRunStatements
                 Dim mystring As String = ""
                 Dim messageitemcount As Integer = 0
                 For Each item As String In bacso.ARFileItems
-                    mystring = mystring & ClientCouponOutput.appendItem(item, False)
+                    mystring = mystring & BelteLin.ClientCouponOutput.appendItem(item, False)
                     If messageitemcount < bacso.ARFileItems.Count - 1 Then
                         mystring += ","
                     End If

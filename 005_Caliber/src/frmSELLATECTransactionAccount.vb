@@ -1,7 +1,7 @@
 Imports System.ComponentModel
 Imports APClasses
-Imports SELLATECClasses
-Imports SELLATECClasses.SELLATECTransactions
+Imports MCBClasses
+Imports MCBClasses.MCBTransactions
 Imports APApplicationLayer
 Imports SharedObjects
 Imports AlmeVo
@@ -9,47 +9,25 @@ Imports CaliberData
 Imports Common_Objects
 Imports CommonClasses.Common
 
-Partial Public Class frmSELLATECTransactionAccount
+Partial Public Class frmMCBTransactionAccount
     Inherits DevExpress.XtraEditors.XtraForm
 
-    Friend WithEvents dgMain As DevExpress.XtraGrid.GridControl
-    Friend WithEvents dgTAccts As ControlsLib.DJDataGridView
-    Friend WithEvents ViewDetailsToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents AddNewEntryToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents ReverseEntryToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents VoidTransactionToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents gvmain As DevExpress.XtraGrid.Views.Grid.GridView
-    Private WithEvents pnlLeft As DevExpress.XtraEditors.PanelControl
-    Friend WithEvents tsbView As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents tsbNew As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents tsbEdit As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents tsbReverse As DevExpress.XtraBars.BarButtonItem
 
 #Region "Local Variables"
-    Private mClientID As Integer
-    Private mCurUnitTransactionAccount As TransactionAccount
-    Private bIsLoading As Boolean
 
 #End Region
 
-    Private lRect As Rectangle
-    Private rRect As Rectangle
 
-    Private bReadOnly As Boolean
 
 #Region "AR Transaction Handling"
-    Private bIsReloading As Boolean
 
-    Private mTokenID As Integer
 
     'Form variable to view details
-    Private fView As frmViewMCBARTransactionRecord
 
 #End Region
 
-#Region "Caliber meets SELLATEC"
+#Region "Caliber meets MCB"
 
-    Private mSELLATECClientID As Integer
 #End Region
 
 #Region "Events"
@@ -95,14 +73,14 @@ Partial Public Class frmSELLATECTransactionAccount
         ViewDetailsToolStripMenuItem.Enabled = gvmain.SelectedRowsCount > 0
         VoidTransactionToolStripMenuItem.Visible = False
         If gvmain.SelectedRowsCount > 0 Then
-            Dim CurrentTransaction As ISellatecTransaction = Me.ARTCollection(gvmain.GetSelectedRows()(0))
-            ReverseEntryToolStripMenuItem.Visible = CurrentTransaction.TransactionType = AlmeVo.Enums.SELLATECTransactionType.SliceContainer
+            Dim CurrentTransaction As IMcbTransaction = Me.ARTCollection(gvmain.GetSelectedRows()(0))
+            ReverseEntryToolStripMenuItem.Visible = CurrentTransaction.TransactionType = AlmeVo.Enums.MCBTransactionType.NonBillable
             If CurrentTransaction.IsReversed Then ReverseEntryToolStripMenuItem.Enabled = False
             If CurrentTransaction.Refund Then ReverseEntryToolStripMenuItem.Enabled = False
-            If CurrentTransaction.TransactionType <> AlmeVo.Enums.SELLATECTransactionType.SliceContainer Then
+            If CurrentTransaction.TransactionType <> AlmeVo.Enums.MCBTransactionType.NonBillable Then
                 VoidTransactionToolStripMenuItem.Visible = True
                 ' An invoice that is already voided keeps Void visible but disabled.
-                If CurrentTransaction.TransactionType = AlmeVo.Enums.SELLATECTransactionType.ArInvoice AndAlso CType(CurrentTransaction, SellatecArInvoiceTransaction).IsInvoiceVoided Then VoidTransactionToolStripMenuItem.Enabled = False
+                If CurrentTransaction.TransactionType = AlmeVo.Enums.MCBTransactionType.Invoice AndAlso CType(CurrentTransaction, McbArInvoiceTransaction).IsInvoiceVoided Then VoidTransactionToolStripMenuItem.Enabled = False
             End If
         End If
     End Sub
@@ -112,8 +90,8 @@ Partial Public Class frmSELLATECTransactionAccount
     ''' that list is visible.
     ''' </summary>
     Private Sub AddNewEntryToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AddNewEntryToolStripMenuItem.Click
-        Dim eNew As New Caliber.frmMCBAREntry(mSELLATECClientID, Me.mClientID, gCore.GetCorporateAccountingClient.ARBasis, Me.mCurUnitTransactionAccount)
-        eNew.LoadForm()
+        Dim eNew As New Caliber.frmMCBAREntry(mMCBClientID, Me.mClientID, gCore.GetCorporateAccountingClient.ARBasis, Me.mCurUnitTransactionAccount)
+        eNew.LoadForm(Nothing)
         If eNew.ShowDialog = Windows.Forms.DialogResult.OK Then
             If Me.dgTAccts.Visible Then
                 ' Column 1 of the selected account row gets the new amount added in place. For
@@ -133,9 +111,9 @@ Partial Public Class frmSELLATECTransactionAccount
             ' The dialog is seeded with the entry's posting date, client, amount and description.
             Dim fReverseEntry As New frmSelDateAndReasonValidated(True, CurrentTransaction.PostingDate, CurrentTransaction.ClientID, CurrentTransaction.Amount, CurrentTransaction.Description, CurrentTransaction.PostingDate)
             If fReverseEntry.ShowDialog = System.Windows.Forms.DialogResult.OK Then
-                Dim gCheck As New SELLATECArTransaction(DT, CurrentTransaction.ClientID, gUsr)
+                Dim gCheck As New MCBArTransaction(DT, CurrentTransaction.ClientID, gUsr)
                 ' The reversal itself, including the posting-days limit, is handled by
-                ' SELLATECArTransaction.
+                ' MCBArTransaction.
                 gCheck.ReverseEntry(CurrentTransaction, fReverseEntry.SelectedDate, gMgmtCoPostingDaysLimit, Me, fReverseEntry.ReversalReason, fReverseEntry.ShowReversal)
             End If
         End If
@@ -148,11 +126,11 @@ Partial Public Class frmSELLATECTransactionAccount
     Private Sub VoidEntryToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles VoidTransactionToolStripMenuItem.Click
         Try
             If gvmain.SelectedRowsCount > 0 Then
-                Dim transaction As ISellatecTransaction = ARTCollection(gvmain.GetSelectedRows()(0))
-                If transaction.TransactionType = AlmeVo.Enums.SELLATECTransactionType.ArPayment Then
-                    Me.VoidPayment(CType(transaction, SellatecArPaymentTransaction))
-                ElseIf transaction.TransactionType = AlmeVo.Enums.SELLATECTransactionType.ArInvoice Then
-                    Me.VoidInvoice(CType(transaction, SellatecArInvoiceTransaction))
+                Dim transaction As IMcbTransaction = ARTCollection(gvmain.GetSelectedRows()(0))
+                If transaction.TransactionType = AlmeVo.Enums.MCBTransactionType.Payment Then
+                    Me.VoidPayment(CType(transaction, McbArPaymentTransaction))
+                ElseIf transaction.TransactionType = AlmeVo.Enums.MCBTransactionType.Invoice Then
+                    Me.VoidInvoice(CType(transaction, McbArInvoiceTransaction))
                 Else
                     Throw New NotImplementedException("The transaction type '" & transaction.TransactionType & "' is not supported for this action.")
                 End If
@@ -165,14 +143,14 @@ Partial Public Class frmSELLATECTransactionAccount
     ''' <summary>
     ''' Voids an AR payment. The payment is loaded first so its PaymentID is known, and a PaymentID
     ''' of zero or less ends the void without showing the reason dialog. On success the payment is
-    ''' voided, its SELLATEC entries are reversed, and it is marked Voided and saved, in that order.
+    ''' voided, its MCB entries are reversed, and it is marked Voided and saved, in that order.
     ''' A failed save stops the method before the reload.
     ''' </summary>
-    Private Sub VoidPayment(paymentTransaction As SellatecArPaymentTransaction)
+    Private Sub VoidPayment(paymentTransaction As McbArPaymentTransaction)
         Dim sError As String = ""
         Dim dtVoidDate As Date = Today
         Dim sVoidReason As String = ""
-        Dim fReason As New Global.AP.frmReason(Global.AP.frmReason.ReasonCodes.Void, 0)
+        Dim fReason As New Global.APVBCheckPrinting.frmReason(Global.APVBCheckPrinting.frmReason.ReasonCodes.PaymentVoid, 0)
         paymentTransaction.LoadPayment(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr.RefID)
         If paymentTransaction.PaymentModel.PaymentID > 0 AndAlso fReason.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' The round trip through a short date string drops the time of day, so the checks
@@ -188,8 +166,8 @@ Partial Public Class frmSELLATECTransactionAccount
             End If
             sVoidReason = fReason.ReasonText
             If paymentTransaction.PaymentModel.Void(dtVoidDate, Me.mTokenID, sVoidReason, sError) Then
-                Dim gCheck As New SELLATECArTransaction(DT, paymentTransaction.PaymentModel.ClientID, gUsr)
-                gCheck.ReverseSELLATECEntriesFromPaymentId(paymentTransaction.PaymentId, dtVoidDate, gMgmtCoPostingDaysLimit, Me, sVoidReason, True)
+                Dim gCheck As New MCBArTransaction(DT, paymentTransaction.PaymentModel.ClientID, gUsr)
+                gCheck.ReverseMCBEntriesFromPaymentId(paymentTransaction.PaymentId, dtVoidDate, gMgmtCoPostingDaysLimit, Me, sVoidReason, True)
                 paymentTransaction.PaymentModel.Voided = True
                 Dim sSaveError As String = ""
                 If Not paymentTransaction.PaymentModel.Save(DT, sSaveError) Then
@@ -211,14 +189,14 @@ Partial Public Class frmSELLATECTransactionAccount
     ''' because every check below reads InvoiceModel and its Payments. Any exception ends up in the
     ''' message box at the end.
     ''' </summary>
-    Private Sub VoidInvoice(invoiceTransaction As SellatecArInvoiceTransaction)
+    Private Sub VoidInvoice(invoiceTransaction As McbArInvoiceTransaction)
         Try
             invoiceTransaction.LoadInvoice(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr.RefID)
             invoiceTransaction.LoadInvoicePayments(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr.RefID)
             Dim sError As String = ""
             Dim dtVoidDate As DateTime = Today
             Dim sVoidReason As String = ""
-            Dim fReason As New Global.AP.frmReason(Global.AP.frmReason.ReasonCodes.VoidInv, invoiceTransaction.InvoiceModel.APBasis)
+            Dim fReason As New Global.APVBCheckPrinting.frmReason(Global.APVBCheckPrinting.frmReason.ReasonCodes.InvoiceVoid, invoiceTransaction.InvoiceModel.APBasis)
             If Not invoiceTransaction.InvoiceModel Is Nothing Then
                 ' Refund invoices carry an AR refund transaction that the void also reverses, so
                 ' the user must confirm first.
@@ -247,10 +225,10 @@ Partial Public Class frmSELLATECTransactionAccount
                         End If
                         sVoidReason = fReason.ReasonText
                         If invoiceTransaction.InvoiceModel.Void(dtVoidDate, sVoidReason, sError) Then
-                            Dim gCheck As New SELLATECArTransaction(DT, invoiceTransaction.InvoiceModel.ClientID, gUsr)
-                            ' The SELLATEC entries are found by the transaction's RefundInvoiceID
+                            Dim gCheck As New MCBArTransaction(DT, invoiceTransaction.InvoiceModel.ClientID, gUsr)
+                            ' The MCB entries are found by the transaction's RefundInvoiceID
                             ' and reversed on the same void date and reason as the invoice.
-                            gCheck.ReverseSELLATECEntriesFromInvoiceId(invoiceTransaction.RefundInvoiceID, dtVoidDate, gMgmtCoPostingDaysLimit, Me, sVoidReason, True)
+                            gCheck.ReverseMCBEntriesFromInvoiceId(invoiceTransaction.RefundInvoiceID, dtVoidDate, gMgmtCoPostingDaysLimit, Me, sVoidReason, True)
                         Else
                             Return
                         End If
@@ -319,8 +297,8 @@ Partial Public Class frmSELLATECTransactionAccount
 
                         sVoidReason = fReason.ReasonText
                         If invoiceTransaction.InvoiceModel.Void(dtVoidDate, sVoidReason, sError) Then
-                            Dim gCheck As New SELLATECArTransaction(DT, invoiceTransaction.InvoiceModel.ClientID, gUsr)
-                            gCheck.ReverseSELLATECEntriesFromInvoiceId(invoiceTransaction.RefundInvoiceID, dtVoidDate, gMgmtCoPostingDaysLimit, Me, sVoidReason, True)
+                            Dim gCheck As New MCBArTransaction(DT, invoiceTransaction.InvoiceModel.ClientID, gUsr)
+                            gCheck.ReverseMCBEntriesFromInvoiceId(invoiceTransaction.RefundInvoiceID, dtVoidDate, gMgmtCoPostingDaysLimit, Me, sVoidReason, True)
                         Else
                             Return
                         End If
@@ -432,7 +410,7 @@ Partial Public Class frmSELLATECTransactionAccount
         tsbView.Enabled = gvmain.SelectedRowsCount > 0 And Not bReadOnly
         tsbEdit.Enabled = gvmain.SelectedRowsCount > 0 And Not bReadOnly
         tsbReverse.Enabled = gvmain.SelectedRowsCount > 0 And Not bReadOnly
-        If gvmain.SelectedRowsCount > 0 AndAlso CType(ARTCollection(gvmain.GetSelectedRows()(0)), ISellatecTransaction).IsReversed Then
+        If gvmain.SelectedRowsCount > 0 AndAlso CType(ARTCollection(gvmain.GetSelectedRows()(0)), IMcbTransaction).IsReversed Then
             tsbReverse.Enabled = False
             tsbEdit.Enabled = False
         End If

@@ -595,7 +595,7 @@ Public Class frmSearchAdvanced
         Try
             Dim Left As Integer = 0
 
-            For Each tab In advSettings.Tabs
+            For Each tab As Common_Objects.AdvSearchSettings.SearchTab In advSettings.Tabs
                 Dim pnl = GetTab(tab.Name.Replace("/", "").Replace(" ", ""))
 
                 If pnl IsNot Nothing Then
@@ -1032,7 +1032,7 @@ Public Class frmSearchAdvanced
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod, "Toolboxes.Advanced Search", New Object() {sender, e}, False)
         Dim sw As Stopwatch = Stopwatch.StartNew
         Try
-            Dim f As New frmAdvSearchConfiguration(advSettings)
+            Dim f As New Telmevia.frmAdvSearchConfiguration(advSettings)
 
             If f.ShowDialog = DialogResult.OK Then
 

@@ -1678,7 +1678,7 @@ Public Class frmSearchResults
     ''' </summary>
     Private Sub OpenInvoice(ByVal iID As Integer)
         If Not DT.UseNewAPProcess() Then
-            Dim fInv As New frmInvoiceEntry(0, 0, iID, gUsr)
+            Dim fInv As New frmInvoiceEntry(0, 0, iID, gUsr, False, New ArrayList)
             fInv.ShowDialog()
         Else
             EventFactory.Factory.RaiseOpenNewAPInvoiceEntryForm(iID)
@@ -1908,7 +1908,7 @@ Public Class frmSearchResults
             ' Worked example: "123 N Main St" gives StreetNum 123, Dir "N" and StreetName "Main
             ' St". "123 Main St" gives Dir "Main" and StreetName "St". The Select below sees that
             ' "Main" is not a direction and joins it back into "Main St".
-            Dim dss_Split As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(dss_address, "(?<StreetNum>\d+) *(?<Dir>.*?) (?<StreetName>.+)\b")
+            Dim dss_Split As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(dss_address, "(?<StreetNum>\d+) *(?<Dir>.*?) (?<StreetName>.+)\b")
 
             streetNum = xNullFunctions.iNull(dss_Split.Groups("StreetNum").Value)
             direction = dss_Split.Groups("Dir").Value
@@ -1925,7 +1925,7 @@ Public Class frmSearchResults
                     direction = ""
             End Select
 
-            Dim dns_Split As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(dns_address, "(?<StreetNum>\d+) *(?<Dir>.*?) (?<StreetName>.+)\b")
+            Dim dns_Split As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(dns_address, "(?<StreetNum>\d+) *(?<Dir>.*?) (?<StreetName>.+)\b")
 
             streetNumN = xNullFunctions.iNull(dns_Split.Groups("StreetNum").Value)
             directionN = dns_Split.Groups("Dir").Value

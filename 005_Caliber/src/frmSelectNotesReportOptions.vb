@@ -249,7 +249,7 @@ Public Class frmSelectNotesReportOptions
     End Sub
 
     Private Sub frmSelectNotesReportOptions_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
-        PaintGradient(Me.ClientRectangle, e)
+        ThemeTools.Functions.PaintGradient(Me.ClientRectangle, e)
     End Sub
 
 End Class

@@ -65,7 +65,7 @@ Partial Public Class frmSendLetter2
         ' GetMethod matches this exact parameter list; if the signature changes and these types
         ' are not updated, it returns Nothing for the logger.
         LoggingService.MethodTimeLogger.Enter(GetType(frmSendLetter2).GetMethod("SetDGColumnReadOnly_THREADSAFE", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing,
-    New Type() {GetType(DataGridView), GetType(DataGridViewColumn), GetType(Boolean)}, Nothing), "Data Hierarchy.Send Letter", False)
+    New System.Type() {GetType(DataGridView), GetType(DataGridViewColumn), GetType(Boolean)}, Nothing), "Data Hierarchy.Send Letter", False)
         Dim sw = Stopwatch.StartNew()
         Try
             Dim del As DEL_SetDGColumnReadOnly
@@ -79,12 +79,12 @@ Partial Public Class frmSendLetter2
             End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(GetType(frmSendLetter2).GetMethod("SetDGColumnReadOnly_THREADSAFE", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing,
-    New Type() {GetType(DataGridView), GetType(DataGridViewColumn), GetType(Boolean)}, Nothing), ex)
+    New System.Type() {GetType(DataGridView), GetType(DataGridViewColumn), GetType(Boolean)}, Nothing), ex)
             Throw
         Finally
             sw.Stop()
             LoggingService.MethodTimeLogger.Log(GetType(frmSendLetter2).GetMethod("SetDGColumnReadOnly_THREADSAFE", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing,
-    New Type() {GetType(DataGridView), GetType(DataGridViewColumn), GetType(Boolean)}, Nothing), sw.ElapsedMilliseconds, "Data Hierarchy.Send Letter")
+    New System.Type() {GetType(DataGridView), GetType(DataGridViewColumn), GetType(Boolean)}, Nothing), sw.ElapsedMilliseconds, "Data Hierarchy.Send Letter")
         End Try
     End Sub
 
@@ -94,7 +94,7 @@ Partial Public Class frmSendLetter2
     ''' </summary>
     Private Function LoadBatchPrintSettings(ByRef erMsg As String) As Boolean
         LoggingService.MethodTimeLogger.Enter(GetType(frmSendLetter2).GetMethod("LoadBatchPrintSettings", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing,
-    New Type() {GetType(String).MakeByRefType()}, Nothing), "Data Hierarchy.Send Letter", False)
+    New System.Type() {GetType(String).MakeByRefType()}, Nothing), "Data Hierarchy.Send Letter", False)
         Dim sw = Stopwatch.StartNew()
         Try
 
@@ -139,18 +139,18 @@ Partial Public Class frmSendLetter2
             Return True
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(GetType(frmSendLetter2).GetMethod("LoadBatchPrintSettings", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing,
-    New Type() {GetType(String).MakeByRefType()}, Nothing), ex)
+    New System.Type() {GetType(String).MakeByRefType()}, Nothing), ex)
             Throw
         Finally
             sw.Stop()
             LoggingService.MethodTimeLogger.Log(GetType(frmSendLetter2).GetMethod("LoadBatchPrintSettings", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing,
-    New Type() {GetType(String).MakeByRefType()}, Nothing), sw.ElapsedMilliseconds, "Data Hierarchy.Send Letter")
+    New System.Type() {GetType(String).MakeByRefType()}, Nothing), sw.ElapsedMilliseconds, "Data Hierarchy.Send Letter")
         End Try
     End Function
 
     Private Sub LoadMiscellaneousTemplates()
         LoggingService.MethodTimeLogger.Enter(GetType(frmSendLetter2).GetMethod("LoadMiscellaneousTemplates", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing,
-    New Type() {}, Nothing), "Data Hierarchy.Send Letter", False)
+    New System.Type() {}, Nothing), "Data Hierarchy.Send Letter", False)
         Dim sw = Stopwatch.StartNew()
         Try
 
@@ -186,18 +186,18 @@ Partial Public Class frmSendLetter2
             cboTemplates.SelectedIndex = -1
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(GetType(frmSendLetter2).GetMethod("LoadMiscellaneousTemplates", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing,
-    New Type() {}, Nothing), ex)
+    New System.Type() {}, Nothing), ex)
             Throw
         Finally
             sw.Stop()
             LoggingService.MethodTimeLogger.Log(GetType(frmSendLetter2).GetMethod("LoadMiscellaneousTemplates", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing,
-    New Type() {}, Nothing), sw.ElapsedMilliseconds, "Data Hierarchy.Send Letter")
+    New System.Type() {}, Nothing), sw.ElapsedMilliseconds, "Data Hierarchy.Send Letter")
         End Try
     End Sub
 
     Private Sub LoadRecipients()
         LoggingService.MethodTimeLogger.Enter(GetType(frmSendLetter2).GetMethod("LoadRecipients", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing,
-    New Type() {}, Nothing), "Data Hierarchy.Send Letter", False)
+    New System.Type() {}, Nothing), "Data Hierarchy.Send Letter", False)
         Dim sw = Stopwatch.StartNew()
         Try
 
@@ -239,12 +239,12 @@ Partial Public Class frmSendLetter2
             End If
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(GetType(frmSendLetter2).GetMethod("LoadRecipients", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing,
-    New Type() {}, Nothing), ex)
+    New System.Type() {}, Nothing), ex)
             Throw
         Finally
             sw.Stop()
             LoggingService.MethodTimeLogger.Log(GetType(frmSendLetter2).GetMethod("LoadRecipients", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing,
-    New Type() {}, Nothing), sw.ElapsedMilliseconds, "Data Hierarchy.Send Letter")
+    New System.Type() {}, Nothing), sw.ElapsedMilliseconds, "Data Hierarchy.Send Letter")
         End Try
     End Sub
 

@@ -188,7 +188,7 @@ Partial Public Class frmSendLetter2
         Try
             OpenDocumentInWord(file)
 
-            Dim ved As New frmViewEditDocument(file)
+            Dim ved As New CaliberPrinting.frmViewEditDocument(file)
             eMsg = ""
             If ved.ShowDialog = Windows.Forms.DialogResult.OK Then
                 If SaveActiveDocument(eMsg, False) Then

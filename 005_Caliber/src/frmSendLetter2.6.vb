@@ -194,7 +194,7 @@ Partial Public Class frmSendLetter2
                 Dim cp As New ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, SharedObjects.Globals.gUsr)
                 If IsEmailBeta(cp) Then
 
-                    Dim frm As New frmEmailSettings(cp, False, True, EmailSettingTypes.MiscellaneousLetters)
+                    Dim frm As New EmailFormsLibrary.Forms.frmEmailSettings(cp, False, True, EmailSettingTypes.MiscellaneousLetters)
                     ' Cancelling here ends the whole send before any print engine exists.
                     If frm.ShowDialog <> Windows.Forms.DialogResult.OK Then Exit Sub
 

@@ -2,7 +2,7 @@ Imports System.Text.RegularExpressions
 Imports Common_Objects
 
 Public Class frmSetDriveOrder
-    Private curGroup As Group
+    Private curGroup As Common_Objects.Group
     Private MouseOverUnit As Unit = Nothing
     Private MouseOverIndex As Integer = -1
     Private arUnits As New ArrayList
@@ -54,7 +54,7 @@ Public Class frmSetDriveOrder
 
         Me.cmbGroups.Items.Clear()
 
-        For Each gr As Group In Cl.Groups
+        For Each gr As Common_Objects.Group In Cl.Groups
 
             Dim cmbo As New SharedObjects.ComboObj(gr.ID, gr.Name)
             cmbo.Tag = gr
@@ -95,9 +95,9 @@ Public Class frmSetDriveOrder
             Return mARLoadedGroups
         End Get
     End Property
-    Private Sub LoadChildGroups(ByVal grp As Group)
+    Private Sub LoadChildGroups(ByVal grp As Common_Objects.Group)
 
-        For Each gr As Group In grp.Groups
+        For Each gr As Common_Objects.Group In grp.Groups
 
             Dim cmbo As New SharedObjects.ComboObj(gr.ID, gr.Name)
             cmbo.Tag = gr

@@ -96,12 +96,12 @@ Public Class frmSimplePath
                 DialogResult = Windows.Forms.DialogResult.None 'Force User to select a button to return
             End If
         Catch ex As Exception
-            LoggingService.MethodTimeLogger.Fault(method:=MethodBase.GetCurrentMethod(), ex:=ex)
+            LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
             ' Logged, then rethrown so the caller still sees the failure.
             Throw
         Finally
             stp.Stop()
-            LoggingService.MethodTimeLogger.Log(method:=MethodBase.GetCurrentMethod(), elapsed:=stp.ElapsedMilliseconds, feature:="AR.Import Lockbox File")
+            LoggingService.MethodTimeLogger.Log(MethodBase.GetCurrentMethod(), stp.ElapsedMilliseconds, "AR.Import Lockbox File")
         End Try
     End Sub
 
@@ -113,11 +113,11 @@ Public Class frmSimplePath
             ' modal form with OK.
             DialogResult = Windows.Forms.DialogResult.OK
         Catch ex As Exception
-            LoggingService.MethodTimeLogger.Fault(method:=MethodBase.GetCurrentMethod(), ex:=ex)
+            LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
             Throw
         Finally
             stp.Stop()
-            LoggingService.MethodTimeLogger.Log(method:=MethodBase.GetCurrentMethod(), elapsed:=stp.ElapsedMilliseconds, feature:="AR.Import Lockbox File")
+            LoggingService.MethodTimeLogger.Log(MethodBase.GetCurrentMethod(), stp.ElapsedMilliseconds, "AR.Import Lockbox File")
         End Try
     End Sub
 
@@ -127,11 +127,11 @@ Public Class frmSimplePath
         Try
             DialogResult = Windows.Forms.DialogResult.Cancel
         Catch ex As Exception
-            LoggingService.MethodTimeLogger.Fault(method:=MethodBase.GetCurrentMethod(), ex:=ex)
+            LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
             Throw
         Finally
             stp.Stop()
-            LoggingService.MethodTimeLogger.Log(method:=MethodBase.GetCurrentMethod(), elapsed:=stp.ElapsedMilliseconds, feature:="AR.Import Lockbox File")
+            LoggingService.MethodTimeLogger.Log(MethodBase.GetCurrentMethod(), stp.ElapsedMilliseconds, "AR.Import Lockbox File")
         End Try
     End Sub
 
@@ -147,11 +147,11 @@ Public Class frmSimplePath
                 dtpChosenPostDate.Enabled = False
             End If
         Catch ex As Exception
-            LoggingService.MethodTimeLogger.Fault(method:=MethodBase.GetCurrentMethod(), ex:=ex)
+            LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
             Throw
         Finally
             stp.Stop()
-            LoggingService.MethodTimeLogger.Log(method:=MethodBase.GetCurrentMethod(), elapsed:=stp.ElapsedMilliseconds, feature:="AR.Import Lockbox File")
+            LoggingService.MethodTimeLogger.Log(MethodBase.GetCurrentMethod(), stp.ElapsedMilliseconds, "AR.Import Lockbox File")
         End Try
     End Sub
 
@@ -161,11 +161,11 @@ Public Class frmSimplePath
         Try
             ThemeTools.Functions.PaintGradient(ClientRectangle, e)
         Catch ex As Exception
-            LoggingService.MethodTimeLogger.Fault(method:=MethodBase.GetCurrentMethod(), ex:=ex)
+            LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
             Throw
         Finally
             stp.Stop()
-            LoggingService.MethodTimeLogger.Log(method:=MethodBase.GetCurrentMethod(), elapsed:=stp.ElapsedMilliseconds, feature:="AR.Import Lockbox File")
+            LoggingService.MethodTimeLogger.Log(MethodBase.GetCurrentMethod(), stp.ElapsedMilliseconds, "AR.Import Lockbox File")
         End Try
     End Sub
 

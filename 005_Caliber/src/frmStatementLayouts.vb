@@ -16,7 +16,7 @@ Public Class frmStatementLayouts
 	''' With screenFactor, this converts preview pixels into 300-dpi bitmap pixels.
 	''' </summary>
 	Dim f As Decimal = res / 100
-	Dim doc As New Drawing.Printing.PrintDocument
+	Dim doc As New System.Drawing.Printing.PrintDocument
 	Dim OCRFont As Font = Nothing
 	Dim bMouseIsDown As Boolean = False
 	Dim startMousePoint As Point

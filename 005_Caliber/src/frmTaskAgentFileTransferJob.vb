@@ -84,7 +84,7 @@ Public Class frmTaskAgentFileTransferJob : Inherits frmTaskAgentJob
         Me.btnSshKeyFile.Enabled = (mode = ScheduleItemOutputTypes.Sftp)
     End Sub
     Private Sub btnSshKeyFile_Click(sender As Object, e As EventArgs) Handles btnSshKeyFile.Click
-        Dim frmKeyFile As New Caliber.Common_Objects.frmSSHKeyFile(True, "")
+        Dim frmKeyFile As New Common_Objects.frmSSHKeyFile(True, "")
         If (frmKeyFile.ShowDialog = Windows.Forms.DialogResult.OK) Then
             ' A missing path leaves the earlier key file unchanged.
             If (frmKeyFile.EncryptionKeyFilePath Is Nothing) Then

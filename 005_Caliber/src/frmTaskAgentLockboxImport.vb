@@ -71,7 +71,7 @@ Public Class frmTaskAgentLockboxImport
 
         'This is a legacy import definition, so assume it is supported by the desktop workstations.
         Dim lookupItem = _importItems.FirstOrDefault(Function(x) x.Key = selectedAbsKey.ToString())
-        Dim importDefinition As New ImportDefinition(Globals.gCore, lookupItem.ID)
+        Dim importDefinition As New DataImport.ImportDefinition(Globals.gCore, lookupItem.ID)
         Dim importFactory As New ImportFactory(Globals.gCore)
         Dim mapper As New frmDataMapperLockbox(Globals.gCore, lookupItem.ID, "")
         mapper.ShowDialog()
@@ -145,7 +145,7 @@ Public Class frmTaskAgentLockboxImport
         '
         ' Legacy Lockbox Import Format
         '
-        Dim legacyImportDefinitions As New List(Of ImportDefinition)()
+        Dim legacyImportDefinitions As New List(Of CommonClasses.ImportDefinition)()
         legacyImportDefinitions = CommonFunctions.GetImportDefinitions(Globals.DT)
 
         For Each legacyItemDefinition In legacyImportDefinitions
@@ -290,7 +290,7 @@ Public Class frmTaskAgentLockboxImport
 
         ' LockboxFileException is caught without a message; any other exception shows its message.
         Try
-            Dim lockboxTransactions As List(Of LockboxTransaction) = Await taskAgentClient.GetLockboxTransactionsAsync(lockboxImportRequest, filePath)
+            Dim lockboxTransactions As List(Of Caliber.TaskAgent.Models.LockboxTransaction) = Await taskAgentClient.GetLockboxTransactionsAsync(lockboxImportRequest, filePath)
 
             ' Nothing means the file could not be read as transactions, so the same file and
             ' request are sent again to fetch the malformed entries instead.
@@ -318,7 +318,7 @@ Public Class frmTaskAgentLockboxImport
         Dim taskAgentPartner = CommonFunctions.GetIntegrationPartner(TASK_AGENT_PARTNER_ID)
         Dim taskAgentClient As New TaskAgentClient(taskAgentPartner.BaseUrl, taskAgentPartner.Token)
         Dim selectedBank As Bank = CommonFunctions.GetBank(ImportBank.BankId, Globals.DT)
-        Dim selectedMgmtCoSetting As MgmtCoSetting = CommonFunctions.GetMgmtCoSetting(Globals.DT)
+        Dim selectedMgmtCoSetting As Telmevia.Base.Models.MgmtCoSetting = CommonFunctions.GetMgmtCoSetting(Globals.DT)
         Dim scheduledJob As TaskAgent.Models.ScheduledJob
 
         ' Create a scheduled job for importing lockbox transactions.
@@ -334,7 +334,7 @@ Public Class frmTaskAgentLockboxImport
                     .Sequence = 0,
                     .Lockbox = New TaskAgent.Models.LockboxConfig() With {
                         .BankId = 1, 'The Task Agent integration only works with one bank for now.
-                        .CaliberBankId = selectedBank.BankID,
+                        .TelmeviaBankId = selectedBank.BankID,
                         .UsePriorAccountNumbers = False,
                         .UseTodayAsPostingDate = False,
                         .Description = $"{selectedBank.Name} Lockbox",

@@ -76,7 +76,7 @@ Public Class frmTaskAgentLockboxJob
         chkRunPaymentApplications.DataBindings.Add(New Binding("Checked", Job.JobConfigurations(0).Lockbox, "RunPaymentApplications", True, DataSourceUpdateMode.OnPropertyChanged))
         txtLockboxDescription.DataBindings.Add(New Binding("EditValue", Job.JobConfigurations(0).Lockbox, "Description", True, DataSourceUpdateMode.OnPropertyChanged))
 
-        lueBanks.DataBindings.Add(New Binding("EditValue", Job.JobConfigurations(0).Lockbox, "CaliberBankId", True, DataSourceUpdateMode.OnPropertyChanged))
+        lueBanks.DataBindings.Add(New Binding("EditValue", Job.JobConfigurations(0).Lockbox, "TelmeviaBankId", True, DataSourceUpdateMode.OnPropertyChanged))
         lueBankServices.DataBindings.Add(New Binding("EditValue", Job.JobConfigurations(0).Lockbox, "BankId", True, DataSourceUpdateMode.OnPropertyChanged))
 
         ' Runs only for a saved job whose stored provider key is not among the providers loaded

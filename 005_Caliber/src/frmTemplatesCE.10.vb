@@ -163,7 +163,7 @@ Partial Public Class frmTemplatesCE
     End Sub
 
     Private Sub mniReportCoverSheetFieldCodes_Click(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles popPrintReportCover.ItemClick
-        PrintFieldCodeList(TemplateTypes.ReportCoverSheet)
+        PrintFieldCodeList(AlmeVo.Enums.TemplateUsageTypes.ReportCoverSheet)
     End Sub
 
     Private Sub cmConvertExistingTemplate_Click(sender As Object, e As EventArgs) Handles cmConvertExistingTemplate.Click

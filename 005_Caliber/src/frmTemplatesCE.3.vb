@@ -5,7 +5,6 @@ Imports APClasses.CBData.LoanData
 Imports APClasses.ConvertData
 Imports APClasses.Documents
 Imports APClasses.Documents.TemplateDocs
-Imports APClasses.Globals
 Imports APClasses.Members
 Imports APClasses.Members.DataBase
 Imports APClasses.Members.Template

@@ -672,7 +672,7 @@ Partial Public Class frmTemplatesCE
 
                 BringWordToFront()
 
-                fDS = New frmViewEditDocument(curTemplate.RTF)
+                fDS = New CaliberPrinting.frmViewEditDocument(curTemplate.RTF)
                 fDS.Text = "View/Edit Template"
                 fDS.Label1.Text = "After making changes to this template, click the 'Save Changes' button for this template to be saved properly in Caliber." & vbNewLine & vbNewLine & "Click 'Cancel' to cancel edits to this template."
                 fDS.btnSaveLetter.Text = "Save Changes"    'This is done for styling reasons, see the comment on the designer code for clarification.
@@ -728,4 +728,25 @@ Partial Public Class frmTemplatesCE
 
         End If
     End Sub
+
+    ''' <summary>
+    ''' Shows the open template (templateID) with each field code replaced by its demo data, as a
+    ''' PDF that can be printed. The demo data belongs to the field codes, so recipientType only
+    ''' names which kind of record the codes stand for. Returns False with sMsg set when that
+    ''' template is not the open one or the PDF could not be made.
+    ''' </summary>
+    Private Function PrintTemplateWithDemoData(templateID As Integer, recipientType As Enums.TemplateRecipientTypes, ByRef sMsg As String) As Boolean
+        If curTemplate Is Nothing OrElse curTemplate.TemplateID <> templateID Then
+            sMsg = "Open the template before showing it with demo data."
+            Return False
+        End If
+        If curTemplate.FieldCodes.Count = 0 Then LoadFieldCodeParameters()
+        templateRTF = ""
+        LoadDemoData(templateRTF, curTemplate.FieldCodes)
+        If Not OpenRTFDocumentAsPDF(templateRTF) Then
+            sMsg = "The template could not be shown with demo data."
+            Return False
+        End If
+        Return True
+    End Function
 End Class

@@ -468,7 +468,7 @@ Partial Public Class frmTemplatesCE
 		' The blank template is loaded before fDS is built, since fDS takes curTemplate.RTF.
 		LoadBlankTemplate()
 
-		fDS = New frmViewEditDocument(curTemplate.RTF)
+		fDS = New CaliberPrinting.frmViewEditDocument(curTemplate.RTF)
 		fDS.Text = "View/Edit Template"
 		fDS.Label1.Text = "After making changes to this template, click the 'Save Changes' button for this template to be saved properly in Caliber." & vbCrLf & vbCrLf & "Click 'Cancel' to cancel edits to this template."
 		fDS.btnSaveLetter.Text = "Save Changes"

@@ -1,4 +1,4 @@
-Imports Caliber.Common_Objects
+Imports Common_Objects
 Imports AlmeVo.Enums
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
@@ -71,7 +71,7 @@ Partial Public Class frmTemplatesCE
     ''' </summary>
     Private WithEvents fChooser As frmFieldCodeChooser
     Private WithEvents fStatus As frmStatus
-    Private WithEvents fDS As frmViewEditDocument
+    Private WithEvents fDS As CaliberPrinting.frmViewEditDocument
 
 
 #End Region

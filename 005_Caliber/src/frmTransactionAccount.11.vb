@@ -1,6 +1,6 @@
 Imports System.Reflection
 Imports Caliber.Alerts
-Imports Caliber.AP.BLL
+Imports Telmevia.AP.BLL
 Imports Common_Objects
 Imports Serilog.Events
 Imports SharedObjects
@@ -177,7 +177,7 @@ Partial Public Class frmTransactionAccount
                     Dim Rows As DataRow() = ds2.Tables("OpenDelinquencyProcesses").Select("DelinquentAmount = 0")
                     For Each row As DataRow In Rows
                         If xNullFunctions.bNull(row("AutoClose"), 0, True) Then
-                            Dim da As New Common_Objects.DelinquencyAction(xNullFunctions.iNull(row("DelinquencyID"), 0, True), 0)
+                            Dim da As New Common_Objects.DelinquencyAction(CInt(xNullFunctions.iNull(row("DelinquencyID"), 0, True)), 0)
                             da.Action = "Auto close delinquency process. Balance Of $0.00"
                             da.ActionDate = Date.Today
                             ' The action is saved before CloseDelinquency runs. Any failure leaves

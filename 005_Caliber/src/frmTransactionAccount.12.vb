@@ -7,7 +7,7 @@ Imports Common_Objects
 Imports CaliberData
 Imports DevExpress.XtraBars
 Imports Caliber.Common
-Imports Caliber.AP.BLL
+Imports Telmevia.AP.BLL
 Imports AlmeVo
 Imports APClasses
 Imports System.Reflection
@@ -177,7 +177,7 @@ Partial Public Class frmTransactionAccount
                                         BlankInvoice.InvoiceID = CInt(ExistingInvoiceIDs(0))
                                         WantToLink = True
                                     Else
-                                        Dim linkToInvForm As New frmSelectFromDatagrid(ExistingInvoiceIDs, InvDS)
+                                        Dim linkToInvForm As New frmSelectFromDatagrid(ExistingInvoiceIDs, InvDS, True)
                                         If linkToInvForm.ShowDialog() = DialogResult.OK Then
                                             BlankInvoice.InvoiceID = linkToInvForm.SelectedInvoiceID
                                             WantToLink = True
@@ -336,7 +336,7 @@ Partial Public Class frmTransactionAccount
                 ' Responses go out once per parent transaction, and only after every bucket has
                 ' posted.
                 For Each AcctRequestID As Integer In RequestTransactionsArray
-                    SendResponseAlert(AcctRequestID)
+                    SendResponseAlert(AcctRequestID, AlmeVo.Enums.AccountingRequestTypes.Refund)
                 Next
             End If
 

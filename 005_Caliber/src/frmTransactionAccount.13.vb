@@ -7,7 +7,7 @@ Imports APStatic
 Imports APStatic.Enums.APEnums
 Imports APVBCentralDispersing
 Imports Caliber.AP.APHelperMethods
-Imports Caliber.AP.BLL
+Imports Telmevia.AP.BLL
 Imports Caliber.AP.Presenters
 Imports Caliber.CreditCardACH.BB
 Imports Caliber.CreditCardACH.Presenters
@@ -86,7 +86,8 @@ Partial Public Class frmTransactionAccount
                         If curBucket Is Nothing Then
                             curBucket = New Bucket With {
                                 .UniqueID = curARTrans.PostingCode.DebitGLAcctID,
-                                .Tag = curARTrans.PostingCode
+                                .Tag = curARTrans.PostingCode,
+                                .PaymentTypeID = FormRefund.RefundMethod
                             }
                             Buckets.Add(curBucket)
                         End If
@@ -214,20 +215,20 @@ Partial Public Class frmTransactionAccount
                             'InvoiceAction Received
                             Dim curStage As Abstracts.AP.APStageAbs = AP.GetProcess.Stages.Find(Function(c) c.Type = WorkFlowTypes.Received)
                             If curStage IsNot Nothing Then
-                                Dim AddedAction = EmptyClass.CreateInvoiceAction(0, curStage, WorkFlowActionTypes.Receive, SharedObjects.Globals.gUsr.RefID, SharedObjects.Globals.gUsr.DisplayFL, RefundPostingDate)
+                                Dim AddedAction = EmptyClass.CreateInvoiceAction(0, curStage, APStatic.Enums.APEnums.WorkFlowActionTypes.Receive, SharedObjects.Globals.gUsr.RefID, SharedObjects.Globals.gUsr.DisplayFL, RefundPostingDate)
                                 AP.Invoice.Actions.Add(AddedAction)
                             End If
 
                             Dim curStageVerify As Abstracts.AP.APStageAbs = AP.GetProcess.Stages.Find(Function(c) c.Type = WorkFlowTypes.Verified)
                             If curStageVerify IsNot Nothing Then
-                                Dim AddedAction = EmptyClass.CreateInvoiceAction(0, curStageVerify, WorkFlowActionTypes.Verify, SharedObjects.Globals.gUsr.RefID, SharedObjects.Globals.gUsr.DisplayFL, RefundPostingDate)
+                                Dim AddedAction = EmptyClass.CreateInvoiceAction(0, curStageVerify, APStatic.Enums.APEnums.WorkFlowActionTypes.Verify, SharedObjects.Globals.gUsr.RefID, SharedObjects.Globals.gUsr.DisplayFL, RefundPostingDate)
                                 AP.Invoice.Actions.Add(AddedAction)
                             End If
                             'InvoiceAction Posted if Cash Basis 
                             If APBasis = AccountingBasis.Cash Then
                                 Dim curStagePosted As Abstracts.AP.APStageAbs = AP.GetProcess.Stages.Find(Function(c) c.Type = WorkFlowTypes.Posted)
                                 If curStagePosted IsNot Nothing Then
-                                    Dim AddedAction = EmptyClass.CreateInvoiceAction(0, curStagePosted, WorkFlowActionTypes.Post, SharedObjects.Globals.gUsr.RefID, SharedObjects.Globals.gUsr.DisplayFL, RefundPostingDate)
+                                    Dim AddedAction = EmptyClass.CreateInvoiceAction(0, curStagePosted, APStatic.Enums.APEnums.WorkFlowActionTypes.Post, SharedObjects.Globals.gUsr.RefID, SharedObjects.Globals.gUsr.DisplayFL, RefundPostingDate)
                                     AP.Invoice.Actions.Add(AddedAction)
                                 End If
                             End If
@@ -266,10 +267,10 @@ Partial Public Class frmTransactionAccount
 
                             Dim CCList = APFunctionClass.LoadCostCenters(ErrorHelper)
                             If CCList IsNot Nothing Then
-                                ' The cost center is matched on UnitID against the form's
-                                ' CostCenterID. No match leaves the payment cost center unset
+                                ' The cost center is matched on its CostCenterID against the
+                                ' form's CostCenterID. No match leaves the payment cost center unset
                                 ' without any error.
-                                Dim selPayCC As Abstracts.General.CostCenterDisplayObjABS = CCList.Find(Function(c) c.UnitID = RefundCostCenterID)
+                                Dim selPayCC As Abstracts.General.CostCenterDisplayObjABS = CCList.Find(Function(c) c.CostCenterID = RefundCostCenterID)
                                 If selPayCC IsNot Nothing Then
                                     AP.Invoice.InvoiceDetails.PaymentCCID = RefundCostCenterID
                                     AP.Invoice.InvoiceDetails.PaymentCostCenter = selPayCC
@@ -289,23 +290,23 @@ Partial Public Class frmTransactionAccount
                                 'ReadyToScheduleAdded Action
                                 Dim curStageRTS As Abstracts.AP.APStageAbs = AP.GetProcess.Stages.Find(Function(c) c.Type = WorkFlowTypes.ReadyToSchedule)
                                 If curStageRTS IsNot Nothing Then
-                                    Dim AddedAction = APBusiness.APFactory.CreateInvoiceAction(0, curStageRTS, SharedObjects.Globals.gUsr.RefID, SharedObjects.Globals.gUsr.DisplayFL, WorkFlowActionTypes.RTP, RefundPostingDate)
+                                    Dim AddedAction = APBusiness.APFactory.CreateInvoiceAction(0, curStageRTS, SharedObjects.Globals.gUsr.RefID, SharedObjects.Globals.gUsr.DisplayFL, APStatic.Enums.APEnums.WorkFlowActionTypes.RTP, RefundPostingDate)
                                     AP.Invoice.Actions.Add(AddedAction)
                                 End If
                                 Dim curStageRTO As Abstracts.AP.APStageAbs = AP.GetProcess.Stages.Find(Function(c) c.Type = WorkFlowTypes.ReadyToOrder)
                                 If curStageRTO IsNot Nothing Then
-                                    Dim AddedAction = APBusiness.APFactory.CreateInvoiceAction(0, curStageRTO, SharedObjects.Globals.gUsr.RefID, SharedObjects.Globals.gUsr.DisplayFL, WorkFlowActionTypes.RTP, RefundPostingDate)
+                                    Dim AddedAction = APBusiness.APFactory.CreateInvoiceAction(0, curStageRTO, SharedObjects.Globals.gUsr.RefID, SharedObjects.Globals.gUsr.DisplayFL, APStatic.Enums.APEnums.WorkFlowActionTypes.RTP, RefundPostingDate)
                                     AP.Invoice.Actions.Add(AddedAction)
                                 End If
                                 Dim curStageRTA As Abstracts.AP.APStageAbs = AP.GetProcess.Stages.Find(Function(c) c.Type = WorkFlowTypes.ReadyToApprove)
                                 If curStageRTA IsNot Nothing Then
-                                    Dim AddedAction = APBusiness.APFactory.CreateInvoiceAction(0, curStageRTA, SharedObjects.Globals.gUsr.RefID, SharedObjects.Globals.gUsr.DisplayFL, WorkFlowActionTypes.RTP, RefundPostingDate)
+                                    Dim AddedAction = APBusiness.APFactory.CreateInvoiceAction(0, curStageRTA, SharedObjects.Globals.gUsr.RefID, SharedObjects.Globals.gUsr.DisplayFL, APStatic.Enums.APEnums.WorkFlowActionTypes.RTP, RefundPostingDate)
                                     AP.Invoice.Actions.Add(AddedAction)
                                 End If
 
                                 Dim curStageRTP As Abstracts.AP.APStageAbs = AP.GetProcess.Stages.Find(Function(c) c.Type = WorkFlowTypes.ReadyToPay)
                                 If curStageRTP IsNot Nothing Then
-                                    Dim AddedAction = EmptyClass.CreateInvoiceAction(0, curStageRTP, WorkFlowActionTypes.ReadyToPayAutomaticViaQueue, SharedObjects.Globals.gUsr.RefID, SharedObjects.Globals.gUsr.DisplayFL, RefundPostingDate)
+                                    Dim AddedAction = EmptyClass.CreateInvoiceAction(0, curStageRTP, APStatic.Enums.APEnums.WorkFlowActionTypes.ReadyToPayAutomaticViaQueue, SharedObjects.Globals.gUsr.RefID, SharedObjects.Globals.gUsr.DisplayFL, RefundPostingDate)
                                     AP.Invoice.Actions.Add(AddedAction)
                                 Else
                                     ErrorHelper.SomethingWrong = True
@@ -345,7 +346,7 @@ Partial Public Class frmTransactionAccount
                                     ' loaded earlier, not against the dataset shown in the dialog.
                                     ' An account that is missing from that list stops the refund
                                     ' here.
-                                    AP.Invoice.InvoiceDetails.PaymentGLAccount = PaymentGLAccounts.Find(Function(a) a.AccountID = FormSelectPaymentAccount.PaymentGLAccountID)
+                                    AP.Invoice.InvoiceDetails.PaymentGLAccount = PaymentGLAccounts.Find(Function(a) a.AccountID = FormSelectPaymentAccount.SelectedPaymentGL)
                                     If AP.Invoice.InvoiceDetails.PaymentGLAccount Is Nothing Then
                                         ErrorHelper.SomethingWrong = True
                                         ErrorHelper.Message = "Could not load the details for the Payment GL Account."

@@ -5,7 +5,7 @@ Imports System.Reflection
 
 Partial Public Class frmTransactionAccount
     Inherits DevExpress.XtraEditors.XtraForm
-    Implements Caliber.AP.BLL.ITransactionAccountView
+    Implements Telmevia.AP.BLL.ITransactionAccountView
 
     ''' <summary>
     ''' Looks for an existing invoice for this payee, amount and unit account whose line items match

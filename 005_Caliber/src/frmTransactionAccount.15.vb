@@ -4,7 +4,7 @@ Imports Serilog
 
 Partial Public Class frmTransactionAccount
     Inherits DevExpress.XtraEditors.XtraForm
-    Implements AP.BLL.ITransactionAccountView
+    Implements Telmevia.AP.BLL.ITransactionAccountView
 
 #Region " Variables "
     REM ############################################################

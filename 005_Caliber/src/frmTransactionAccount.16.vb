@@ -1,5 +1,5 @@
 Imports BelteLin
-Imports Caliber.AP.BLL
+Imports Telmevia.AP.BLL
 Imports Common_Objects
 Imports CommonClasses
 Imports DevExpress.XtraEditors

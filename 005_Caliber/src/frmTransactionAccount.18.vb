@@ -1,7 +1,7 @@
 Imports System.ComponentModel
 Imports System.Reflection
 Imports BelteLin.BLL
-Imports Caliber.AP.BLL
+Imports Telmevia.AP.BLL
 Imports CaliberData
 Imports CommonClasses
 Imports Common_Objects

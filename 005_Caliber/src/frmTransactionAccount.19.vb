@@ -4,7 +4,7 @@ Imports APVBCentralDispersing
 Imports BelteLin.ARAutomation
 Imports CaliberData
 Imports Caliber.Base.Interfaces
-Imports Caliber.AP.BLL
+Imports Telmevia.AP.BLL
 Imports AlmeVo
 Imports SharedObjects
 
@@ -357,7 +357,7 @@ Partial Public Class frmTransactionAccount
                         fStatus.ShowDialog()
 
                     Case Else
-                        Dim aBank As CaliberData.BankData.BankMini = Common_Objects.CommonFunctions.GetBank(Common_Objects.CommonFunctions.GetBankIdForDebitArAccount(curARTransaction.ID), DT)
+                        Dim aBank As Common_Objects.Bank = Common_Objects.CommonFunctions.GetBank(Common_Objects.CommonFunctions.GetBankIdForDebitArAccount(curARTransaction.ID), DT)
                         ' Only banks reporting integration V1 get a check lookup here. For any
                         ' other bank the click does nothing.
                         If aBank.IsBankIntegrationV1() Then

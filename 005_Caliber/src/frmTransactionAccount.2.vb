@@ -1,4 +1,4 @@
-Imports Caliber.AP.BLL
+Imports Telmevia.AP.BLL
 Imports Common_Objects
 Imports ControlsLib
 

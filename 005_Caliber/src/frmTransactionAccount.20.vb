@@ -14,7 +14,7 @@ Imports DevExpress.XtraTreeList
 Imports DevExpress.XtraTreeList.Columns
 Imports DevExpress.XtraTreeList.Nodes
 Imports System.Timers
-Imports Caliber.AP.BLL
+Imports Telmevia.AP.BLL
 Imports Caliber.Common_Objects
 Imports System.Drawing.Printing
 Imports DevExpress.XtraGrid.Columns

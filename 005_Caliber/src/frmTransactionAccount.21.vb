@@ -6,18 +6,11 @@ Imports Abstracts.General
 
 Partial Public Class frmTransactionAccount
     Inherits DevExpress.XtraEditors.XtraForm
-    Implements AP.BLL.ITransactionAccountView
+    Implements Telmevia.AP.BLL.ITransactionAccountView
 
 #Region " Delegates ---------------------------"
-    Private Delegate Sub DEL_ClearDGSelection()
-    Private Delegate Sub DEL_ClearDGMain()
-    Private Delegate Sub DEL_RefreshMe()
-    Private Delegate Sub DEL_Close()
     Private Delegate Sub DEL_SetDGDataSource(ByVal dg As DevExpress.XtraGrid.GridControl, dt As DataTable)
     Private Delegate Sub DEL_SetDGColumnWidths(ByVal dg As DevExpress.XtraGrid.GridControl)
-    Private Delegate Sub DEL_ShowFrmEdit()
-    Private Delegate Sub DEL_ShowFrmView()
-    Private Delegate Sub DEL_SetlblTodaysBalanceText(ByVal sText As String, ByVal bVisible As Boolean)
 
 #End Region
 
@@ -69,13 +62,13 @@ Partial Public Class frmTransactionAccount
     ''' Every read builds a new presenter bound to this view and Globals.DT, so no state carries
     ''' over between reads. AccountPresenter and LedgerPresenter do the same.
     ''' </summary>
-    Private ReadOnly Property Presenter As Caliber.AP.BLL.TransactionAccountPresenter
+    Private ReadOnly Property Presenter As Telmevia.AP.BLL.TransactionAccountPresenter
         Get
             LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "Shared.Transaction Account Ledger", False)
             Dim sw = Stopwatch.StartNew()
 
             Try
-                Return New AP.BLL.TransactionAccountPresenter(Me, Globals.DT)
+                Return New Telmevia.AP.BLL.TransactionAccountPresenter(Me, Globals.DT)
             Catch ex As Exception
                 LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
                 Throw
@@ -86,13 +79,13 @@ Partial Public Class frmTransactionAccount
         End Get
     End Property
 
-    Private ReadOnly Property AccountPresenter As Caliber.AP.BLL.TransactionAccountPresenter
+    Private ReadOnly Property AccountPresenter As Telmevia.AP.BLL.TransactionAccountPresenter
         Get
             LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "Shared.Transaction Account Ledger", False)
             Dim sw = Stopwatch.StartNew()
 
             Try
-                Return New AP.BLL.TransactionAccountPresenter(Me, Globals.DT)
+                Return New Telmevia.AP.BLL.TransactionAccountPresenter(Me, Globals.DT)
             Catch ex As Exception
                 LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
                 Throw
@@ -103,13 +96,13 @@ Partial Public Class frmTransactionAccount
         End Get
     End Property
 
-    Private ReadOnly Property LedgerPresenter As Caliber.AP.BLL.TransactionAccountPresenter
+    Private ReadOnly Property LedgerPresenter As Telmevia.AP.BLL.TransactionAccountPresenter
         Get
             LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "Shared.Transaction Account Ledger", False)
             Dim sw = Stopwatch.StartNew()
 
             Try
-                Return New AP.BLL.TransactionAccountPresenter(Me, Globals.DT)
+                Return New Telmevia.AP.BLL.TransactionAccountPresenter(Me, Globals.DT)
             Catch ex As Exception
                 LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
                 Throw
@@ -138,6 +131,9 @@ Public Class Bucket
     Public Property List As New ArrayList
 
     Public Property Tag
+
+    ''' <summary>The payment type (frmRefund.RefundMethod) the bucket's refund invoice is paid by.</summary>
+    Public Property PaymentTypeID As Integer
 End Class
 
 ''' <summary>

@@ -6,7 +6,7 @@ Imports Common_Objects
 Imports DevExpress.XtraGrid.Columns
 Imports DevExpress.XtraGrid.Views.Base
 Imports DevExpress.XtraGrid.Views.Grid
-Imports Caliber.AP.BLL
+Imports Telmevia.AP.BLL
 
 #End Region
 
@@ -50,7 +50,7 @@ Partial Public Class frmTransactionAccount
     ''' The presenter is created on first use of Value rather than during construction, and it
     ''' receives this form as its view.
     ''' </summary>
-    Private _transactionAccountPresenter As New Lazy(Of TransactionAccountPresenter)(Function() New TransactionAccountPresenter(Me))
+    Private _transactionAccountPresenter As New Lazy(Of TransactionAccountPresenter)(Function() New TransactionAccountPresenter(Me, Globals.DT))
     Dim mNotesLoc As Point = Point.Empty
 #End Region
 

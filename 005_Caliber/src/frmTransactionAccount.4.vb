@@ -2,11 +2,11 @@ Imports System.Reflection
 Imports AlmeVo
 Imports Caliber.Core
 Imports Caliber.Core.Base
-Imports Caliber.AP.BLL
+Imports Telmevia.AP.BLL
 
 Partial Public Class frmTransactionAccount
     Inherits DevExpress.XtraEditors.XtraForm
-    Implements Caliber.AP.BLL.ITransactionAccountView
+    Implements Telmevia.AP.BLL.ITransactionAccountView
 
 
 #Region "Fields"
@@ -435,25 +435,76 @@ Partial Public Class frmTransactionAccount
 
 #End Region
 
-    Public Property HideBalanceZeroAccount As Boolean Implements Caliber.AP.BLL.ITransactionAccountView.HideBalanceZeroAccount
+    Public Property HideBalanceZeroAccount As Boolean Implements Telmevia.AP.BLL.ITransactionAccountView.HideBalanceZeroAccount
 
-    Public Property LoadFromDb As Boolean Implements Caliber.AP.BLL.ITransactionAccountView.LoadFromDb
+    Public Property LoadFromDb As Boolean Implements Telmevia.AP.BLL.ITransactionAccountView.LoadFromDb
 
     ''' <summary>
     ''' Requires mCurUnitAccount to be set. Reading this before an account is loaded throws.
     ''' </summary>
-    Public ReadOnly Property CurUnitAccountId() As Integer Implements Caliber.AP.BLL.ITransactionAccountView.CurUnitAccountId
+    Public ReadOnly Property CurUnitAccountId() As Integer Implements Telmevia.AP.BLL.ITransactionAccountView.CurUnitAccountId
         Get
             Return xNullFunctions.iNull(Me.mCurUnitAccount.ID)
         End Get
     End Property
 
-    Public ReadOnly Property CurUnitTransactionAccountId() As Integer Implements Caliber.AP.BLL.ITransactionAccountView.CurUnitTransactionAccountId
+    Public ReadOnly Property CurUnitTransactionAccountId() As Integer Implements Telmevia.AP.BLL.ITransactionAccountView.CurUnitTransactionAccountId
         Get
             ' Requires mCurUnitTransactionAccount to be set.
             Return Me.mCurUnitTransactionAccount.TAcctID
         End Get
     End Property
+
+    ''' <summary>
+    ''' Keeps the summary rows in the tag shape LoadTransactionAccountsBox reads: the account at 0
+    ''' and the row holding its Balance at 1.
+    ''' </summary>
+    Public Sub ReplaceUnitAccountList(unitAccounts As IEnumerable(Of DataRow)) Implements ITransactionAccountView.ReplaceUnitAccountList
+        mDGVRows = New List(Of DataGridViewRow)
+        For Each r As DataRow In unitAccounts
+            Dim ta As New Common_Objects.TransactionAccount With {
+                .TAcctID = xNullFunctions.iNull(r("TAcctID"), 0, True),
+                .TAcctName = xNullFunctions.sNull(r("TAcctName"), 0, True),
+                .IsDefault = xNullFunctions.bNull(r("IsDefault"), 0, True)}
+            mDGVRows.Add(New DataGridViewRow With {.Tag = New Object() {ta, r}})
+        Next
+    End Sub
+
+    Public Sub LoadTransactionAccountsBox() Implements ITransactionAccountView.LoadTransactionAccountsBox
+        dgTAccts.ClearDG()
+        If mDGVRows Is Nothing Then Exit Sub
+        For Each row As DataGridViewRow In mDGVRows
+            Dim r As New ControlsLib.DJDataGridViewRow()
+            Dim t As Common_Objects.TransactionAccount = Nothing
+            Dim bal As Decimal = 0
+            If TypeOf row.Tag Is Object() Then
+                t = DirectCast(DirectCast(row.Tag, Object())(0), Common_Objects.TransactionAccount)
+                bal = xNullFunctions.decNull(DirectCast(row.Tag, Object())(1)("Balance"))
+            ElseIf TypeOf row.Tag Is Common_Objects.TransactionAccount Then
+                t = DirectCast(row.Tag, Common_Objects.TransactionAccount)
+                If row.Cells.Count > 2 Then bal = xNullFunctions.decNull(row.Cells(2).Value)
+            End If
+            r.Tag = t
+            r.CreateCells(dgTAccts, xNullFunctions.Ensure2Digits(t.TAcctID), t.TAcctName, bal)
+        Next
+        dgTAccts.SetProperties()
+    End Sub
+
+    ''' <summary>
+    ''' Selects the account with this ID; ID 0, or an ID no longer listed, selects the default account.
+    ''' </summary>
+    Public Sub SelectedUnitTransactionAccountById(transactionAccountId As Integer) Implements ITransactionAccountView.SelectedUnitTransactionAccountById
+        Dim found As DataGridViewRow = Nothing
+        For Each r As DataGridViewRow In dgTAccts.AllRows
+            Dim ta = DirectCast(r.Tag, Common_Objects.TransactionAccount)
+            If ta.TAcctID = transactionAccountId Then found = r : Exit For
+            If found Is Nothing AndAlso ta.IsDefault Then found = r
+        Next
+        If found Is Nothing Then Exit Sub
+        dgTAccts.ClearSelection()
+        dgTAccts.SelectRow(found)
+        mCurUnitTransactionAccount = DirectCast(found.Tag, Common_Objects.TransactionAccount)
+    End Sub
 
     Private Function GetTAccountName(ByVal taID As Integer, ByRef sAccountName As String, ByRef sTransAccountNumber As String, ByRef erMsg As String) As Boolean
         LoggingService.MethodTimeLogger.Enter(MethodInfo.GetCurrentMethod(), "Shared.Transaction Account Ledger", New Object() {taID, sAccountName, sTransAccountNumber, erMsg})

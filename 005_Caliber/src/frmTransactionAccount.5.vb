@@ -15,7 +15,7 @@ Imports CaliberData
 Imports Common_Objects
 Imports CommonClasses
 Imports Delinquency
-Imports Caliber.AP.BLL
+Imports Telmevia.AP.BLL
 
 Partial Public Class frmTransactionAccount
     Inherits DevExpress.XtraEditors.XtraForm

@@ -2,7 +2,7 @@ Imports AlmeVo
 Imports AlmeVo.Enums
 Imports Common_Objects
 Imports DevExpress.XtraEditors.Repository
-Imports Caliber.AP.BLL
+Imports Telmevia.AP.BLL
 Imports SharedObjects
 Imports CommonClasses
 Imports AccountingDetail = Common_Objects.AccountingDetail

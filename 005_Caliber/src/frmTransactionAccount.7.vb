@@ -8,7 +8,7 @@ Imports DevExpress.XtraGrid.Views.Grid
 Imports AlmeVo
 Imports AlmeVo.xNullFunctions
 Imports AP
-Imports Caliber.AP.BLL
+Imports Telmevia.AP.BLL
 Imports Common_Objects
 Imports CaliberPrinting
 Imports DataCore
@@ -395,7 +395,7 @@ Partial Public Class frmTransactionAccount
     End Sub
 
     '-------------------------------------------------------------------------------
-    Public Sub AddToPCBuckets(ByRef pcBuckets As ArrayList, ByVal art As ARTransaction) Implements ITransactionAccountView.AddToPCBuckets
+    Public Sub AddToPCBuckets(ByRef pcBuckets As ArrayList, ByVal art As ARTransaction)
         ' Each bucket is a ListItem whose Value is the posting code ID and whose Tag is the
         ' running open balance for that code.
         Dim pc As CaliberData.PostingCode = art.PostingCode
@@ -421,7 +421,7 @@ Partial Public Class frmTransactionAccount
     End Sub
 
     '-------------------------------------------------------------------------------
-    Public Sub SelectItem(ByVal tid As Integer) Implements ITransactionAccountView.SelectItem
+    Public Sub SelectItem(ByVal tid As Integer)
         ' The grid row to select is the transaction's position in ARTCollection. An unknown ID
         ' selects nothing.
         For Each art As ARTransaction In ARTCollection

@@ -7,7 +7,7 @@ Imports System.Threading
 
 Partial Public Class frmTransactionAccount
     Inherits DevExpress.XtraEditors.XtraForm
-    Implements Caliber.AP.BLL.ITransactionAccountView
+    Implements Telmevia.AP.BLL.ITransactionAccountView
 
     ''' <summary>
     ''' This builds and sends an AREntryReceipt alert for the accepted request. A request type other

@@ -12,12 +12,12 @@ Imports Serilog
 Imports Serilog.Context
 Imports CaliberData
 Imports CaliberData.Core
-Imports Caliber.AP.BLL
+Imports Telmevia.AP.BLL
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class frmTransactionAccount
     Inherits DevExpress.XtraEditors.XtraForm
-    Implements AP.BLL.ITransactionAccountView
+    Implements Telmevia.AP.BLL.ITransactionAccountView
 
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -78,8 +78,8 @@ Partial Public Class frmTransactionAccount
     ''' Rectangle is a structure, so assigning one of these copies the value. Changing the copy
     ''' leaves the stored field unchanged.
     ''' </summary>
-    Private lRect As Rectangle
-    Private rRect As Rectangle
+    Private lRect As System.Drawing.Rectangle
+    Private rRect As System.Drawing.Rectangle
 
 
     'track doc codes, posting dates and amounts

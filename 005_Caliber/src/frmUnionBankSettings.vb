@@ -55,7 +55,7 @@ Public Class frmUnionBankSettings
             Try
                 Dim intergration = Common_Objects.CommonFunctions.GetIntegrationPartner(_integrationPartnerID)
                 Dim taskAgentClient As New TaskAgentClient(intergration.BaseUrl, intergration.Token)
-                Dim mgmtCoSetting As MgmtCoSetting = Common_Objects.CommonFunctions.GetMgmtCoSetting(DT)
+                Dim mgmtCoSetting As Telmevia.Base.Models.MgmtCoSetting = Common_Objects.CommonFunctions.GetMgmtCoSetting(DT)
 
                 Dim credential = New Caliber.TaskAgent.Models.ThirdPartyCredential With {
                 .ThirdPartyCredentialId = CredentialID,

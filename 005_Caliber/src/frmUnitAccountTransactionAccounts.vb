@@ -440,7 +440,7 @@ Public Class frmUnitAccountTransactionAccounts
 
             ' The detail form receives the toggle's Down state, so it uses the same hide or show
             ' choice as this grid.
-            Dim f1 As New frmTransactionAccount(Nothing, False) With {
+            Dim f1 As New frmTransactionAccount(CType(Nothing, List(Of DataGridViewRow)), False) With {
                 .HideBalanceZeroAccount = bbiShowHideZeroBalance.Down,
                 .LoadFromDb = True,
                 .Location = Globals.fMain.Location,

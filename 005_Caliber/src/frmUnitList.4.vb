@@ -5,14 +5,6 @@ Imports Common_Objects
 Partial Public Class frmUnitList
     Inherits Common_Objects.ToolboxBase
 
-    'bc9-167 and bc9-192
-    Private mToggleState As AlmeVo.Enums.ToggleStates
-    Private mMode As AlmeVo.Enums.PlatMapModes
-    Private mSubGroupBC As Color
-    Private mARSG As ArrayList
-
-    Friend WithEvents dgMain As ControlsLib.DJDataGridView
-
 #Region "Controlled Methods"
 
     ''' <summary>
@@ -20,7 +12,7 @@ Partial Public Class frmUnitList
     ''' </summary>
     Private Sub RunGenerateAccountNumbers(ByVal Source As String)
         LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod, "Dashboard Toolboxes.Unit List", New Object() {Source}, False)
-        Dim stopwatch = Stopwatch.StartNew()
+        Dim stopwatch = System.Diagnostics.Stopwatch.StartNew()
 
         Try
 
@@ -48,7 +40,7 @@ Partial Public Class frmUnitList
     ''' </summary>
     Private Sub UpdateDisplayNames()
         LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod, "Dashboard Toolboxes.Unit List", False)
-        Dim stopwatch = Stopwatch.StartNew()
+        Dim stopwatch = System.Diagnostics.Stopwatch.StartNew()
 
         Try
             Dim strError As String = ""
@@ -79,7 +71,7 @@ Partial Public Class frmUnitList
     ''' </summary>
     Private Sub PaintThisRow(ByRef dgr As DataGridViewRow)
         LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod, "Dashboard Toolboxes.Unit List", New Object() {dgr}, False)
-        Dim stopwatch = Stopwatch.StartNew()
+        Dim stopwatch = System.Diagnostics.Stopwatch.StartNew()
 
         Try
             ' Starts Transparent, so a single-bit toggle whose bit is not set leaves the row
@@ -191,7 +183,7 @@ Partial Public Class frmUnitList
 
     Private Sub RepaintUnitList()
         LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod, "Dashboard Toolboxes.Unit List", False)
-        Dim stopwatch = Stopwatch.StartNew()
+        Dim stopwatch = System.Diagnostics.Stopwatch.StartNew()
 
         Try
             ' Paints every row before Reset, so Reset runs only once all rows are coloured.

@@ -269,7 +269,7 @@ Partial Public Class frmUnitList
                         Dim fuad As New frmDXUnitAccountEntry(UA, True, True, True, False, IIf(mRentalOwner, True, IIf(mRenter, True, False)), True)
                         fuad.IsNewlyCreatedContactFromUnitList = True
                         fuad.ForceMM = True
-                        UA.LoadPrimaryContact()
+                        UA.LoadPrimaryContact("")
                         fuad.AddressSameAsUnit = True
                         fuad.IsEntity = False
                         fuad.IsPerson = True

@@ -1,5 +1,5 @@
-Imports Caliber.APClasses
-Imports Caliber.DataImport
+Imports APClasses
+Imports DataImport
 Imports Caliber.Common_Objects.DataSetExtension
 Imports ControlsLib
 
@@ -310,7 +310,7 @@ Partial Public Class frmVendors
                     Dim iVendorID As Integer = xNullFunctions.iNull(DirectCast(dgMain.SelectedRows.Item(0).Tag, System.Data.DataRow).Item("VendorID"), 0, True)
                     ' DeleteObject takes the object type, the vendor ID and the acting user's
                     ' RefID, in that order.
-                    sSQL = "EXEC DeleteObject " & dbObjectType.Vendor & ", " & xNullFunctions.iNull(iVendorID, 1, True) & ", " & xNullFunctions.iNull(gUsr.RefID, 1, True)
+                    sSQL = "EXEC DeleteObject " & AlmeVo.Enums.ObjectTypes.Vendor & ", " & xNullFunctions.iNull(iVendorID, 1, True) & ", " & xNullFunctions.iNull(gUsr.RefID, 1, True)
                     DT.ExecuteSQL(sSQL, sRet, Nothing)
                     ' The row is removed from the grid directly instead of reloading the whole
                     ' list.

@@ -367,19 +367,6 @@ Partial Public Class frmViewARTransactionRecord
     End Sub
 
     Private Delegate Sub DEL_Close()
-    Private Delegate Sub DEL_SetCheckBoxChecked(ByVal chk As ControlsLib.TGCheckBox, ByVal bChecked As Boolean)
-    Private Delegate Sub DEL_SetCheckBoxVisible(ByVal chk As ControlsLib.TGCheckBox, ByVal bvis As Boolean)
-    Private Delegate Sub DEL_SetDGVisible(ByVal dg As ControlsLib.DJDataGridView, ByVal bvis As Boolean)
-    Private Delegate Sub DEL_SetLabelBorder(ByVal ll As ControlsLib.DJLabel, ByVal bShowBorder As Boolean)
-    Private Delegate Sub DEL_SetLabelText(ByVal ll As ControlsLib.DJLabel, ByVal txt As String)
-    Private Delegate Sub DEL_SetLabelVisible(ByVal ll As ControlsLib.DJLabel, ByVal bVis As Boolean)
-    Private Delegate Sub DEL_SetLinkLabelTag(ByVal ll As ControlsLib.DJLinkLabel, ByVal tag As Object)
-    Private Delegate Sub DEL_SetLinkLabelText(ByVal ll As ControlsLib.DJLinkLabel, ByVal txt As String)
-    Private Delegate Sub DEL_SetLinkLabelVisible(ByVal ll As ControlsLib.DJLinkLabel, ByVal bVis As Boolean)
-    Private Delegate Sub DEL_SetMemoEditText(ByVal txt As DevExpress.XtraEditors.MemoEdit, ByVal str As String)
-    Private Delegate Sub DEL_SetPBImage(ByVal pb As System.Windows.Forms.PictureBox, ByVal img As System.Drawing.Image)
-    Private Delegate Sub DEL_SetTextBoxText(ByVal txt As ControlsLib.DJTextBox, ByVal str As String)
-    Private Delegate Sub DEL_SetTextBoxVisible(ByVal txt As ControlsLib.DJTextBox, ByVal bVis As Boolean)
 
     ''' <summary>
     ''' The InvokeRequired check lets any thread call this. The close is marshalled to the status

@@ -168,7 +168,7 @@ Public Class frmViewMCBARTransactionRecord
         Try
             If Not mCurTrans.IsReversed Then
                 If mCurTrans.TransactionType = Enums.MCBTransactionType.AR_Payment OrElse
-                (mCurTrans.TransactionType = Enums.MCBTransactionType.AR_Fee AndAlso DirectCast(mCurTrans, MCBTransactions.McbArNonBillableTransaction).PostingCodeType = Globals.PostingCodeTypes.iFinanceCharge) Then
+                (mCurTrans.TransactionType = Enums.MCBTransactionType.AR_Fee AndAlso DirectCast(mCurTrans, MCBTransactions.McbArNonBillableTransaction).PostingCodeType = Globals.iFinanceChargePostingCodeType) Then
                     SetTextBoxText_THREADSAFE(txtOpenAmount, CDbl(mCurTrans.FormattedAmount).ToString("C2") - mAmountApplied)
                 End If
             End If
@@ -612,7 +612,7 @@ Public Class frmViewMCBARTransactionRecord
 
         ' A LockboxRecordID of zero or less does nothing.
         If Ar.LockboxRecordID > 0 Then
-            Dim lbr As Integrations.Banking.LockboxRecord = GetLockboxRecord(CInt(Ar.LockboxRecordID))
+            Dim lbr As Common_Objects.LockboxRecord = GetLockboxRecord(CInt(Ar.LockboxRecordID))
             ' The bank partner is the one for the bank of this transaction's debit AR account.
             Dim bip As Integrations.Banking.BankIntegrationPartner = GetBankIntegrationPartner(GetBankIdForDebitArAccount(Ar.ID))
             Dim ci As Integrations.Banking.CheckImage

@@ -192,7 +192,7 @@ Public Class frmViewer
             m_xlWorkBooks.Close()
             m_xlApp.Quit()
             m_xlApp = Nothing
-            Functions.releaseObject(m_xlApp)
+            Common_Objects.Globals.releaseObject(m_xlApp)
             Dim pInto As ProcessStartInfo = New ProcessStartInfo(xFile)
             Process.Start(pInto)
 

@@ -19,7 +19,7 @@ Partial Public Class frmViolation
     Private Sub tsbEditPicture_Click(sender As Object, e As EventArgs) Handles tsbEditPicture.ItemClick
 
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "Toolboxes.Violation Viewer.Violation", New Object() {sender, e}, False)
-        Dim stopWatch = Stopwatch.StartNew()
+        Dim stopWatch = System.Diagnostics.Stopwatch.StartNew()
         Try
             EditPicture()
         Catch __ex As Exception
@@ -37,7 +37,7 @@ Partial Public Class frmViolation
         Dim pr As PicRec
         Dim NewPictureForm As frmPicRec
         Dim eMsg As String
-        Dim stopWatch = Stopwatch.StartNew()
+        Dim stopWatch = System.Diagnostics.Stopwatch.StartNew()
         Try
             ' Needs both a selected item and a loaded image; otherwise nothing happens. Because
             ' this uses And, both sides are always evaluated.
@@ -118,7 +118,7 @@ Partial Public Class frmViolation
     Private Function SavePicRecWithRetry(ByRef pr As PicRec, ByRef eMsg As String) As Boolean
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "Toolboxes.Violation Viewer.Violation", New Object() {pr, eMsg}, False)
         Dim sMsg As String
-        Dim stopWatch = Stopwatch.StartNew()
+        Dim stopWatch = System.Diagnostics.Stopwatch.StartNew()
         Try
             'Save with retry
             Do
@@ -149,7 +149,7 @@ Partial Public Class frmViolation
         Dim pr As PicRec
         Dim indx As Integer
         Dim eMsg As String
-        Dim stopWatch = Stopwatch.StartNew()
+        Dim stopWatch = System.Diagnostics.Stopwatch.StartNew()
         Try
             If lstPictures.SelectedItem IsNot Nothing Then
                 If MsgBox("Are you sure you want to delete this picture?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Confirm Delete") = MsgBoxResult.Yes Then
@@ -202,7 +202,7 @@ Partial Public Class frmViolation
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "Toolboxes.Violation Viewer.Violation", New Object() {sender, e}, False)
         Dim pr As PicRec
         Dim path As String
-        Dim stopWatch = Stopwatch.StartNew()
+        Dim stopWatch = System.Diagnostics.Stopwatch.StartNew()
         Try
             If lstPictures.SelectedItem IsNot Nothing Then
                 pr = DirectCast(lstPictures.SelectedItem, PicRec)
@@ -233,7 +233,7 @@ Partial Public Class frmViolation
     Private Sub SaveToFileToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SaveToFileToolStripMenuItem.Click
 
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "Toolboxes.Violation Viewer.Violation", New Object() {sender, e}, False)
-        Dim stopWatch = Stopwatch.StartNew()
+        Dim stopWatch = System.Diagnostics.Stopwatch.StartNew()
         Try
             ' The menu item goes through the toolbar button so both share one save path.
             tsbSavePicture.PerformClick()
@@ -249,7 +249,7 @@ Partial Public Class frmViolation
 
     Private Sub cmImage_Opening(sender As Object, e As CancelEventArgs) Handles cmImage.Opening
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "Toolboxes.Violation Viewer.Violation", New Object() {sender, e}, False)
-        Dim stopWatch = Stopwatch.StartNew()
+        Dim stopWatch = System.Diagnostics.Stopwatch.StartNew()
         Try
             ' Save to file is offered only while a picture is displayed.
             SaveToFileToolStripMenuItem.Enabled = pbMain.Image IsNot Nothing
@@ -266,7 +266,7 @@ Partial Public Class frmViolation
     Private Sub tsbSavePicture_Click(sender As Object, e As EventArgs) Handles tsbSavePicture.ItemClick
 
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "Toolboxes.Violation Viewer.Violation", New Object() {sender, e}, False)
-        Dim stopWatch = Stopwatch.StartNew()
+        Dim stopWatch = System.Diagnostics.Stopwatch.StartNew()
         Try
             If lstPictures.SelectedItem IsNot Nothing Then
                 Dim sfd As New SaveFileDialog
@@ -302,7 +302,7 @@ Partial Public Class frmViolation
     ''' </summary>
     Private Sub btnPlayPause_Click(sender As System.Object, e As System.EventArgs) Handles btnOpenRecording.Click
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "Toolboxes.Violation Viewer.Violation", New Object() {sender, e}, False)
-        Dim stopWatch = Stopwatch.StartNew()
+        Dim stopWatch = System.Diagnostics.Stopwatch.StartNew()
         Try
 
             If lstRecs.SelectedItem IsNot Nothing Then
@@ -330,7 +330,7 @@ Partial Public Class frmViolation
     Private Sub lstRecs_DoubleClick(sender As Object, e As EventArgs) Handles lstRecs.DoubleClick
 
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "Toolboxes.Violation Viewer.Violation", New Object() {sender, e}, False)
-        Dim stopWatch = Stopwatch.StartNew()
+        Dim stopWatch = System.Diagnostics.Stopwatch.StartNew()
         Try
             EditRecording()
         Catch __ex As Exception
@@ -347,7 +347,7 @@ Partial Public Class frmViolation
 
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "Toolboxes.Violation Viewer.Violation", New Object() {sender, e}, False)
         Dim pr As PicRec
-        Dim stopWatch = Stopwatch.StartNew()
+        Dim stopWatch = System.Diagnostics.Stopwatch.StartNew()
         Try
             ' When the selection is cleared, the boxes keep the values of the last selected
             ' recording.
@@ -374,7 +374,7 @@ Partial Public Class frmViolation
         Dim eMsg As String
         Dim mg As MiniGlobals
         Dim path As String
-        Dim stopWatch = Stopwatch.StartNew()
+        Dim stopWatch = System.Diagnostics.Stopwatch.StartNew()
         Try
             If lstRecs.SelectedItem IsNot Nothing Then
                 pr = DirectCast(lstRecs.SelectedItem, PicRec)

@@ -92,14 +92,6 @@ Partial Public Class frmViolation
         fStatus.Close()
     End Sub
 
-    Private Sub tsbNewNote_Click(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles tsbNewNote.ItemClick
-
-    End Sub
-
-    Private Sub tsbEditNote_Click(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles tsbEditNote.ItemClick
-
-    End Sub
-
     Private Sub lstPictures_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstPictures.DragEnter
         ' Only file drops are accepted, and they are shown as a copy.
         If e.Data.GetDataPresent(DataFormats.FileDrop) Then e.Effect = DragDropEffects.Copy Else e.Effect = DragDropEffects.None

@@ -44,10 +44,6 @@ Partial Public Class frmViolation
 
 #Region " Delegates "
 
-    ''' <summary>
-    ''' Signature for passing a list and an item to Invoke from another thread.
-    ''' </summary>
-    Private Delegate Sub DEL_AddObjectToList(ByVal lst As TGListBox, ByVal obj As Object)
 
 #End Region
 

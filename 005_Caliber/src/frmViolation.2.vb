@@ -370,7 +370,7 @@ Partial Public Class frmViolation
          End If
 
          If bReadOnly Then
-            Functions.RecurseReadonlyControls(Me, Me.btnCancel)
+            Functions.RecurseReadonlyControls(Me, New ArrayList From {Me.btnCancel})
             Me.tsHearingContainer.Enabled = False
             Me.tsPicturesContainer.Enabled = False
             Me.tsVoiceRecordingsContainer.Enabled = False

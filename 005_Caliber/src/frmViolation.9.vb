@@ -403,7 +403,7 @@ Partial Public Class frmViolation
 
                         Dim pic As Image = Image.FromStream(bmpStream)
 
-                        pic.FixImageOrientation()
+                        UtilityClasses.Imaging.ImageHelper.FixImageOrientation(pic)
 
                         ' The picture is never enlarged past its own size along the side that is
                         ' fitted.
@@ -455,7 +455,7 @@ Partial Public Class frmViolation
             Dim sError As String = ""
 
             Try
-                With New frmPicRec(Enums.ObjectTypes.Violation)
+                With New frmPicRec(AlmeVo.Enums.ObjectTypes.Violation)
                     .Text = "Add Picture"
                     .lblAuthor.Text = (gUsr.FirstName & " " & gUsr.LastName).Trim
                     .chkPicture.Checked = True

@@ -38,6 +38,6 @@ Public Class frmYearSelector
     End Sub
 
     Private Sub frmYearSelector_Paint(sender As Object, e As PaintEventArgs) Handles MyBase.Paint
-        Functions.PaintGradient(ClientRectangle, e)
+        ThemeTools.Functions.PaintGradient(ClientRectangle, e)
     End Sub
 End Class

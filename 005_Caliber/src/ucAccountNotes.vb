@@ -1,4 +1,4 @@
-Imports Caliber.AP.BLL
+Imports Telmevia.AP.BLL
 Imports AlmeVo.xNullFunctions
 Imports System.IO
 Imports Note = CommonClasses.Note
@@ -25,7 +25,7 @@ Public Class ucAccountNotes
     ''' The note owner from gCore always wins. The unit passed to LoadData or LoadUnitAndAccount is
     ''' used only when gCore has no current unit.
     ''' </summary>
-    Public ReadOnly Property Unit As Unit
+    Public ReadOnly Property Unit As Unit Implements IAccountNotesView.Unit
         Get
             If gCore.CurrentUnit IsNot Nothing Then
                 Return gCore.CurrentUnit
@@ -35,7 +35,7 @@ Public Class ucAccountNotes
         End Get
     End Property
 
-    Public ReadOnly Property UnitAccount As UnitAccount
+    Public ReadOnly Property UnitAccount As UnitAccount Implements IAccountNotesView.UnitAccount
         Get
             If gCore.CurrentUnitAccount IsNot Nothing Then
                 Return gCore.CurrentUnitAccount
@@ -638,7 +638,7 @@ Public Class ucAccountNotes
         MsgBox(message, MsgBoxStyle.Exclamation, title)
     End Sub
 
-    Friend Sub LoadUnitAndAccount(unitAccount As UnitAccount, unit As Unit) Implements IAccountNotesView.LoadUnitAndAccount
+    Friend Sub LoadUnitAndAccount(unitAccount As UnitAccount, unit As Unit)
         Me._unit = unit
         _unitAccount = unitAccount
     End Sub

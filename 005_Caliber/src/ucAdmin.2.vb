@@ -17,7 +17,7 @@ Partial Public Class ucAdmin
     ''' do.
     ''' </summary>
     Public WithEvents fTV As frmDXMainTreeView
-    Public WithEvents fAlerts As Caliber.Alerts.frmAlerts
+    Public WithEvents fAlerts As Global.Alerts.frmAlerts
     Public WithEvents fSearch As Caliber.frmSearch
     Public WithEvents fAdvSearch As Caliber.frmSearchAdvanced
     Public WithEvents fIV As Caliber.frmInvoiceViewer
@@ -26,7 +26,7 @@ Partial Public Class ucAdmin
     Public WithEvents fDV As Caliber.frmDelinquencyViewer
     Public WithEvents fAV As Caliber.frmDXArchitecturalViewer
     Public WithEvents fDP As Caliber.frmDepositsViewer
-    Public WithEvents fTasks As Caliber.Tasks.frmTaskViewer
+    Public WithEvents fTasks As Global.Tasks.frmTaskViewer
 
 #Region "Define custom properties for other ucbasedashboard"
     ''' <summary>

@@ -341,7 +341,7 @@ Partial Public Class ucAdmin
             ' The form's size is captured before docking and put back afterwards, so the form
             ' keeps its own size whatever DockWindow does to it.
             Dim sz As System.Drawing.Size = fSearch.Size
-            DockWindow(fSearch, DevExpress.XtraBars.Docking.DockingStyle.Right, "Search")
+            DockWindow(fSearch, DevExpress.XtraBars.Docking.DockingStyle.Right, "Search", True)
             fSearch.Size = sz
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
@@ -428,7 +428,7 @@ Partial Public Class ucAdmin
     ''' </summary>
     Function CheckTasksActivated(ByRef active As Integer, ByRef erMsg As String) As Boolean
         Try
-            Dim erNo As Boolean = gDT.SelectScalarInteger("EXEC [CheckTasksActivated]", active, erMsg)
+            Dim erNo As Boolean = DT.SelectScalarInteger("EXEC [CheckTasksActivated]", active, erMsg)
             If erNo = False Then Return False
         Catch ex As Exception
             erMsg = ex.Message

@@ -177,7 +177,7 @@ Partial Public Class ucAdmin
                 'If this data is from the banking integration, then this is a lockbox record, get the check
                 'from the banking integration.
                 Dim bkPart As Integrations.Banking.BankIntegrationPartner = CommonFunctions.GetBankIntegrationPartner(bankId)
-                Dim lrecord As Integrations.Banking.LockboxRecord = CommonFunctions.GetLockboxRecord(lr.LockboxID)
+                Dim lrecord As Common_Objects.LockboxRecord = CommonFunctions.GetLockboxRecord(lr.LockboxID)
 
                 Dim bkIntegration As Integrations.Banking.IIntegratedBank = BankIntegration.BankIntegrationFactory.GetIntegratedBank(bkPart)
                 Dim bkArImage As Integrations.Banking.CheckImage = bkIntegration.GetArCheckImage(bkPart.CustomerId, lrecord.LockboxCode, lrecord.BankAccountNumber.ToString, lr.PostingDate, lrecord.GetExternalId)
@@ -286,7 +286,7 @@ Partial Public Class ucAdmin
                       "Are you sure you want to remove " & PropName & " from the Caliber Payment Gateway?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "WARNING -- THIS ACTION CANNOT BE UNDONE.") = MsgBoxResult.Yes Then
             ' The property is removed only after the user answers Yes. Success or failure is
             ' reported to the user, not returned to the caller.
-            Dim LeaseClass As New BelteLin.CaliberGatewayPayLease(DT.ConnectionString, DT.URL, DT.ConnectionType, "")
+            Dim LeaseClass As New BelteLin.CaliberGatewayPayLease(DT.ConnectionString, DT.URL, DT.ConnectionType, "", "")
             Dim err As String = ""
             Dim RetVal As Boolean = LeaseClass.RemoveProperty(CalPropID, err)
 
@@ -464,7 +464,7 @@ Partial Public Class ucAdmin
         CreatedByMe = gUsr.RefID = created
         IsRental = Me.IsRental(mType, RefID)
 
-        Dim fNote As New frmNote(NoteID, CreatedByMe, mType, IsRentalType:=IsRental, refid:=RefID)
+        Dim fNote As New frmNote(NoteID, CreatedByMe, mType, bIsRental:=IsRental, docID:=0)
         fNote.ShowDialog()
     End Sub
 

@@ -391,7 +391,7 @@ Partial Public Class ucAdmin
                         ' UseNewAPProcess is checked again, so the right entry form opens even if
                         ' the setting changed since OpenInvoice checked it.
                         If Not DT.UseNewAPProcess() Then
-                            Dim fi As New AP___Invoice_Entry.frmInvoiceEntry(0, clientID, iID, gUsr)
+                            Dim fi As New AP___Invoice_Entry.frmInvoiceEntry(0, clientID, iID, gUsr, False, Nothing)
                             If fi.ShowDialog() = DialogResult.OK Then
                             End If
                         Else
@@ -418,7 +418,7 @@ Partial Public Class ucAdmin
                     ' procedure path.
                     If CIDs.Contains(clientID) Then
                         If Not DT.UseNewAPProcess() Then
-                            Dim fi As New AP___Invoice_Entry.frmInvoiceEntry(0, clientID, iID, gUsr)
+                            Dim fi As New AP___Invoice_Entry.frmInvoiceEntry(0, clientID, iID, gUsr, False, Nothing)
                             If fi.ShowDialog() = DialogResult.OK Then
                             End If
                         Else

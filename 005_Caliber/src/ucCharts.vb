@@ -424,16 +424,16 @@ Partial Public Class ucCharts
             Dim refType As Int16 = -1
             If gCore.CurrentUnit IsNot Nothing Then
                 refID = gCore.CurrentUnit.UnitID
-                refType = eReferenceType.Unit
+                refType = AlmeVo.Enums.ObjectTypes.Unit
             ElseIf gCore.CurrentGroup IsNot Nothing Then
                 refID = gCore.CurrentGroup.ID
-                refType = eReferenceType.Group
+                refType = AlmeVo.Enums.ObjectTypes.Group
             ElseIf gCore.CurrentClient IsNot Nothing Then
                 refID = gCore.CurrentClient.ClientID
-                refType = eReferenceType.Client
+                refType = AlmeVo.Enums.ObjectTypes.Client
             ElseIf gCore.CurrentDivision IsNot Nothing Then
                 refID = gCore.CurrentDivision.DivisionID
-                refType = eReferenceType.Division
+                refType = AlmeVo.Enums.ObjectTypes.Division
             End If
             levelParams.Add(BuildParam.BuildParam(OleDb.OleDbType.Integer, refID, "@RefID", ParameterDirection.Input, 0))
             levelParams.Add(BuildParam.BuildParam(OleDb.OleDbType.SmallInt, refType, "@RefType", ParameterDirection.Input, 0))

@@ -23,7 +23,7 @@ Public Class ucClient
     Private WithEvents fINT As frmInterest
     Public WithEvents fCnt As frmDXClientContacts
     Public WithEvents fV As New frmVendors
-    Private WithEvents fReporting As New frmReports
+    Private WithEvents fReporting As New frmReports(0, AlmeVo.Enums.ReportsToolboxTypes.Client)
     Private WithEvents fKB As New frmKBSettings
     Private WithEvents fCCR As New frmCCRs
     Private WithEvents fRAM As New frmReserveAssetManagement
@@ -162,7 +162,7 @@ Public Class ucClient
 
             fCnt = New frmDXClientContacts
             fV = New frmVendors
-            fReporting = New frmReports
+            fReporting = New frmReports(0, AlmeVo.Enums.ReportsToolboxTypes.Client)
             fKB = New frmKBSettings
             fCCR = New frmCCRs
             fNT = New frmNotesToolbox
@@ -367,7 +367,7 @@ Public Class ucClient
 
         fCnt = New frmDXClientContacts
         fV = New frmVendors
-        fReporting = New frmReports
+        fReporting = New frmReports(0, AlmeVo.Enums.ReportsToolboxTypes.Client)
         fKB = New frmKBSettings
         fCCR = New frmCCRs
         fNT = New frmNotesToolbox

@@ -18,7 +18,6 @@ Partial Public Class ucDXContact
 #Region "Declarations"
     Public Event SomethingChanged As SomethingChangedEventHandler
 
-    Private Property _ContactEditMode As ContactEditMode
 
     '5/8/2019 - v5.3.8.2 - Make this maybe visible to control the displaying of certain other features
     Public WriteOnly Property IsNewlyCreatedContactFromUnitList As Boolean

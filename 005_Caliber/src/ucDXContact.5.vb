@@ -374,9 +374,9 @@ Partial Public Class ucDXContact
                 If (ds.Tables("L1").Rows.Count > 0) Then
                     For Each row As DataRow In ds.Tables("L1").Rows
                         If hx = "" Then
-                            hx = Format(AlmeVo.xNullFunctions.dNull(row.Item("DateCreated"), 0, True), "M/d/yy h:mm tt")
+                            hx = Strings.Format(AlmeVo.xNullFunctions.dNull(row.Item("DateCreated"), 0, True), "M/d/yy h:mm tt")
                         Else
-                            hx = hx & vbCrLf & Format(AlmeVo.xNullFunctions.dNull(row.Item("DateCreated"), 0, True), "M/d/yy h:mm tt")
+                            hx = hx & vbCrLf & Strings.Format(AlmeVo.xNullFunctions.dNull(row.Item("DateCreated"), 0, True), "M/d/yy h:mm tt")
                         End If
                     Next
                 Else
@@ -391,9 +391,9 @@ Partial Public Class ucDXContact
                 If (ds.Tables("L2").Rows.Count > 0) Then
                     For Each row As DataRow In ds.Tables("L2").Rows
                         If hx = "" Then
-                            hx = Format(AlmeVo.xNullFunctions.dNull(row.Item("DateCreated"), 0, True), "M/d/yy h:mm tt")
+                            hx = Strings.Format(AlmeVo.xNullFunctions.dNull(row.Item("DateCreated"), 0, True), "M/d/yy h:mm tt")
                         Else
-                            hx = hx & vbCrLf & Format(AlmeVo.xNullFunctions.dNull(row.Item("DateCreated"), 0, True), "M/d/yy h:mm tt")
+                            hx = hx & vbCrLf & Strings.Format(AlmeVo.xNullFunctions.dNull(row.Item("DateCreated"), 0, True), "M/d/yy h:mm tt")
                         End If
                     Next
                 Else
@@ -459,4 +459,182 @@ Partial Public Class ucDXContact
 
         Return ""
     End Function
+
+#Region "Loading the tabs"
+    ''' <summary>
+    ''' Fits the picture box to the photo inside the box's container, keeping the photo's aspect
+    ''' ratio: a 300x400 photo in a 200x100 container becomes 75x100.
+    ''' </summary>
+    Private Sub ResizePhoto(ByVal img As System.Drawing.Image, ByVal pb As PictureBox)
+        If img Is Nothing OrElse pb.Parent Is Nothing OrElse img.Width = 0 OrElse pb.Parent.Width = 0 Then Exit Sub
+        pb.SizeMode = PictureBoxSizeMode.Zoom
+        If img.Height / img.Width > pb.Parent.Height / pb.Parent.Width Then
+            pb.Height = pb.Parent.Height
+            pb.Width = CInt(img.Width / img.Height * pb.Height)
+        Else
+            pb.Width = pb.Parent.Width
+            pb.Height = CInt(img.Height / img.Width * pb.Width)
+        End If
+    End Sub
+
+    Private Sub LoadFamilyMembers()
+        Dim eMsg As String = ""
+        If Not _Contact.LoadFamilyMembers(eMsg) Then MsgBox(eMsg, MsgBoxStyle.Exclamation, gBrandName)
+        uFamily.LoadControl(_Contact, _ReadOnly)
+    End Sub
+
+    Private Sub LoadPets()
+        Dim eMsg As String = ""
+        If Not _Contact.LoadPets(eMsg) Then MsgBox(eMsg, MsgBoxStyle.Exclamation, gBrandName)
+        uPets.LoadControl(_Contact, _ReadOnly)
+    End Sub
+
+    Private Sub LoadAlternateAddresses()
+        Dim eMsg As String = ""
+        If Not _Contact.LoadAlternateAddresses(eMsg) Then MsgBox(eMsg, MsgBoxStyle.Exclamation, gBrandName)
+        uAltAddresses.LoadControl(_Contact, _CurUnit, _ReadOnly)
+    End Sub
+
+    ''' <summary>
+    ''' An opt-out with OptOutEntirely set checks "Entirely"; otherwise each opt-out ticks the box
+    ''' of its kind under "Certain info".
+    ''' </summary>
+    Private Sub LoadDirectoryOptOuts()
+        Dim eMsg As String = ""
+        If Not _Contact.LoadDirectoryOptOuts(eMsg) Then MsgBox(eMsg, MsgBoxStyle.Exclamation, gBrandName)
+        Dim wasLoading As Boolean = _Loading
+        _Loading = True
+        Dim entirely As Boolean = _Contact.DirectoryOptOuts.Any(Function(o) o.OptOutEntirely)
+        rDOOEntirely.Checked = entirely
+        rDOOCertainInfo.Checked = Not entirely
+        For Each o In _Contact.DirectoryOptOuts
+            Select Case o.OptOutType
+                Case Enums.OptOutTypes.Name : chkDOOOptOutName.Checked = True
+                Case Enums.OptOutTypes.UnitAddress : chkDOOUnitAddress.Checked = True
+                Case Enums.OptOutTypes.MailingAddress : chkDOOMailingAddress.Checked = True
+                Case Enums.OptOutTypes.Phone : chkDOOPhone.Checked = True
+                Case Enums.OptOutTypes.Email : chkDOOEmail.Checked = True
+            End Select
+        Next
+        pnlOptOut.Enabled = rDOOCertainInfo.Checked And Not _ReadOnly
+        _Loading = wasLoading
+    End Sub
+
+    ''' <summary>
+    ''' Fills the contact's mail matrix (one row per kind of correspondence); only Mail and Email
+    ''' can be changed, and not when the control is read-only.
+    ''' </summary>
+    Private Sub LoadMailingMatrixItems()
+        Dim ds As New DataSet
+        Dim strMsg As String = ""
+        DT.SelectFill("EXEC LoadMailingMatrixItems " & xNullFunctions.iNull(_Contact.ContactID, 1, True) & ", " & CInt(CommonClasses.MailingMatrixItem.UserTypes.Contact), "MMC", ds, strMsg)
+        _Contact.MailingMatrices.Clear()
+        If ds.Tables.Contains("MMC") Then
+            For Each dr As DataRow In ds.Tables("MMC").Rows
+                _Contact.MailingMatrices.Add(New MailingMatrixSetting(dr))
+            Next
+        End If
+        gcMailMatrix.DataSource = Nothing
+        gcMailMatrix.DataSource = _Contact.MailingMatrices
+        Dim sShow() As String = {"Correspondence", "Mail", "Email"}
+        For Each col As DevExpress.XtraGrid.Columns.GridColumn In gvMailMatrix.Columns
+            col.Visible = sShow.Contains(col.FieldName)
+            If col.Visible Then col.VisibleIndex = Array.IndexOf(sShow, col.FieldName)
+            col.OptionsColumn.AllowEdit = (col.FieldName = "Mail" OrElse col.FieldName = "Email") AndAlso Not _ReadOnly
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Lays out the client's custom fields for this contact: a check box with its own text, any
+    ''' other field under a label with its name.
+    ''' </summary>
+    Private Function LoadCustomFields(ByVal clientID As Integer, ByRef errStr As String) As Boolean
+        Dim ds As New DataSet
+        Dim sSQL As String = "EXEC [LoadRefCustomFieldData] " & xNullFunctions.iNull(clientID, 1) & "," & xNullFunctions.iNull(_Contact.ContactID, 1) & "," & xNullFunctions.iNull(Enums.ObjectTypes.Contact, 1)
+        If Not DT.SelectFill(sSQL, "CCFD", ds, errStr) Then Return False
+        _ARCFDataObjects = New ArrayList()
+        pnlCFData.Controls.Clear()
+        Dim yLoc As Integer = 6
+        For Each dr As DataRow In ds.Tables("CCFD").Rows
+            Dim oCFD As New CFData(dr, clientID)
+            _ARCFDataObjects.Add(oCFD)
+            If oCFD.CTL Is Nothing Then Continue For
+            If oCFD.DataType = Enums.CustomFieldTypes.Boolean Then
+                oCFD.CTL.Text = oCFD.FieldName
+            Else
+                Dim lbl As New Label With {.Text = oCFD.FieldName & ":", .AutoSize = True, .Location = New System.Drawing.Point(8, yLoc), .BackColor = System.Drawing.Color.Transparent}
+                pnlCFData.Controls.Add(lbl)
+                yLoc = lbl.Bottom + 1
+            End If
+            oCFD.CTL.Location = New System.Drawing.Point(11, yLoc)
+            oCFD.CTL.Enabled = Not _ReadOnly
+            pnlCFData.Controls.Add(oCFD.CTL)
+            yLoc = oCFD.CTL.Bottom + 4
+        Next
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Saves the changed custom fields under the contact's ID (a new contact has its ID only once it
+    ''' is saved). The first failure stops, with erMsg set; fields saved before it stay saved.
+    ''' </summary>
+    Public Function SaveCustomFields(ByVal contactID As Integer, ByRef erMsg As String) As Boolean
+        For Each cfd As CFData In _ARCFDataObjects
+            cfd.RefID = contactID
+            If cfd.Changed Then
+                If Not cfd.Save(erMsg) Then
+                    erMsg = "Failed to save custom fields." & vbCrLf & erMsg
+                    Return False
+                End If
+                cfd.Changed = False
+            End If
+        Next
+        Return True
+    End Function
+#End Region
+
+#Region "Names"
+    ''' <summary>
+    ''' The chosen display format's text; "Other" and an entity use the typed name.
+    ''' </summary>
+    Private Function GetDisplayName() As String
+        If rOther.Checked OrElse rEntity.Checked Then Return txtOther.Text
+        Dim rb As RadioButton = GetSelectedRadioButton()
+        Return If(rb Is Nothing, txtDisplayName.Text, rb.Text)
+    End Function
+
+    ''' <summary>
+    ''' Checks the display format whose text is this name, or "Other" with the name typed in.
+    ''' </summary>
+    Public Sub SetDisplayName(ByVal name As String)
+        AdjustRBText()
+        txtDisplayName.Text = name
+        For Each rb As RadioButton In {rFFL, rFLFL, rTTFL, rTTL, rFF}
+            If rPerson.Checked AndAlso rb.Enabled AndAlso rb.Text = name Then
+                rb.Checked = True
+                Exit Sub
+            End If
+        Next
+        rOther.Checked = True
+        txtOther.Text = name
+    End Sub
+
+    ''' <summary>
+    ''' Names the login history boxes after the people, and shows the second login and second
+    ''' birth date only when a second person is named.
+    ''' </summary>
+    Private Sub ShowBasedOnNames()
+        Dim name1 As String = Trim(txtFirstName1.Text & " " & txtLastName1.Text)
+        Dim name2 As String = Trim(txtFirstName2.Text & " " & txtLastName2.Text)
+        If name1 = "" Then name1 = If(rEntity.Checked AndAlso txtEntity.Text <> "", txtEntity.Text, "Contact 1")
+        Dim hasSecond As Boolean = rPerson.Checked AndAlso name2 <> ""
+        lblLoginContact1.Text = "Login History (" & name1 & "):"
+        lblLoginContact2.Text = "Login History (" & If(name2 = "", "Contact 2", name2) & "):"
+        pnlSecondLogin.Visible = hasSecond
+        pnlLoginContact2.Visible = hasSecond AndAlso chkAllowSecondLogin.Checked
+        lblLoginContact2.Visible = pnlLoginContact2.Visible
+        lblDOB2.Visible = hasSecond
+        dtpDOB2.Visible = hasSecond
+    End Sub
+#End Region
 End Class

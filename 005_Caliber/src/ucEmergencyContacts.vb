@@ -26,7 +26,7 @@ Public Class ucEmergencyContacts
 
         ' An account with no contacts is reloaded on every call.
         If _CurUnitAccount.EmergencyContacts.Count = 0 Then
-            _CurUnitAccount.LoadEmergencyContacts()
+            _CurUnitAccount.LoadEmergencyContacts("")
         End If
 
         ' Each load replaces the list, so references taken earlier from EmergencyContacts still

@@ -7,7 +7,7 @@ Imports DevExpress.XtraTreeList.Nodes
 Imports System.IO
 
 Public Class ucMGMTGroup
-    Inherits SharedObjects.ucBaseDashboard
+    Inherits ucBaseDashboard
     Public Class GroupSettings
         Private mPlural As String
         Private mSingular As String
@@ -459,7 +459,7 @@ Public Class ucMGMTGroup
     End Function
 
     Private Sub btnChange_Click(sender As Object, e As EventArgs) Handles btnChange.Click
-        Dim f As New frmChangeGroupInfo(Globals.gCore.CurrentClient.ClientID)
+        Dim f As New frmChangeGroupInfo(Globals.gCore.CurrentClient.ClientID, False, Globals.gCore.CurrentGroup.ID)
         Dim msg As String = ""
 
         f.LoadForm(Globals.gCore.CurrentGroup.Name, Globals.gCore.CurrentGroup.GroupTypeText, Globals.gCore.CurrentGroup.Code, Globals.gCore.CurrentGroup.ManagerName, Globals.gCore.CurrentGroup.CostCenterID, Globals.gCore.CurrentGroup.ACHAccountID)

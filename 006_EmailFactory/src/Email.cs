@@ -131,7 +131,31 @@ namespace EmailFactory
                 System,
                 ComplianceLetter = Compliance,
                 WorkOrder = Maintenance,
-                Escrows = EscrowDocuments
+                Escrows = EscrowDocuments,
+                // Names the 005 (Caliber) files use.
+                GlobalArc = Architectural,
+                DelinquencyNotice = Delinquency,
+                // Names the 005 (Caliber) files use.
+                FormLetterWAttachment = 9,
+                FourthAccount = 10,
+                etAuto = 11,
+                // The old setting kinds the main window (005 frmMain) converts.
+                DELINQUENCY_GLOBAL = 12,
+                PASSWORD_RESET = 13,
+                BILLING_GLOBAL = 14,
+                SUPPORT = 15,
+                DELINQUENCY_NOTICE = 16,
+                INVOICE_APPROVAL_REQUEST = 17,
+                WELCOME_EMAIL = 18,
+                EmailType_Manager = 19,
+                // Names the program (005) uses: the same as a member above, or one no member above stands for.
+                Order = Maintenance,
+                EscrowAgent = EscrowDocuments,
+                DelinquencyStatement = Delinquency,
+                ArchitecturalDocument = Architectural,
+                // Names the program's (005) letter and delinquency forms use.
+                Alerts = Alert,
+                DelinquencyLetters = Delinquency,
             }
             EmailSettingTypes mType;
             public EmailSettingTypes Type 

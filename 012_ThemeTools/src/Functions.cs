@@ -61,7 +61,77 @@ namespace ThemeTools
 			Linear,
 			NewGradient,
 			Normal,
-			Vertical
+			Vertical,
+
+			// Names the 005 (Caliber) forms pass (date filter, fee types); the shared default end colour.
+			Central,
+			DiagonalRightUp,
+			ForwardDiagonal,
+			VistaGradient,
+
+			// Names the 005 (Caliber) status, report-filter and printed-document forms pass; the shared default end colour.
+			Alert_Screens,
+			Arrears_Screens,
+			DarkRight,
+			General,
+			HAZM,
+			Issues,
+			MH,
+			Main_Menu,
+			Risks,
+			// Names the 005 (Caliber) files use.
+			Blue_DarkBlue = 38,
+			DarkRed_Red = 39,
+			Dark_Light = 40,
+			FiveColor = 41,
+			Gradient = 42,
+			Gradient3 = 43,
+			LeftToRight = 44,
+			Light = 45,
+			Light_Dark = 46,
+			Vertical_Bottom = 47,
+			Vertical_Center = 48,
+			Vertical_Mid = 49,
+			Vertical_Top = 50,
+			theme_color = 51,
+			// Names the program's (005) forms pass; they take the shared default end colour.
+			AP_APTaxAccount,
+			Abstract,
+			Automatic,
+			FilterSearch,
+			Green,
+			LeftBottomToRightTop,
+			LeftTopToRightBottom,
+			PropertyLocation,
+			Purple,
+			Standard,
+			Teal,
+			gt_Blue,
+			gt_Green,
+			gt_Peach,
+			gt_Purple,
+			// The program's (005) theme names for the colours above.
+			DelinquencyTheme = Delinquency,
+			MaintenanceTheme = Maintenance,
+			ViolationTheme = Violations,
+			ArchitectureTheme = Architectural,
+
+			// Names the 005 (Caliber) filter, picture, time and status forms (g4's) pass; the shared default end colour.
+			Edit,
+			History,
+			Management,
+			Rectangular,
+			Vertical737,
+			SuperiorBrown,
+			FarmBoyGreen,
+			// The misc filter's (005) names, by plat map mode; default end colour too.
+			LicenseColorHorizontal,
+			ViolationColorHorizontal,
+			MiscColorHorizontal,
+			ProblemColorHorizontal,
+			// Names the program (005) uses: the same as a member above, or one no member above stands for.
+			LinearVertical = 67,
+			Medium = 68,
 		}
 		[DebuggerStepThrough]
 		public static void PaintGradient(System.Drawing.Rectangle rect, ref PaintEventArgs e)

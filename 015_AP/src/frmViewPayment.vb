@@ -1532,8 +1532,8 @@ Public Class frmViewPayment
     Private Sub btnRedrawCheckImage_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnRedrawCheckImage.Click
         If Not curPayment Is Nothing Then
             Dim p As New APClasses.CheckPrinting(DT.connectionString, DT.URL, DT.ConnectionType, gUsr.RefID)
-            Dim acctPay As New AccountPaymentCollection(DT.connectionString, DT.URL, DT.ConnectionType, gUsr.RefID)
-            Dim clAcct As New ClientAccountCollection(DT.connectionString, DT.URL, DT.ConnectionType, gUsr.RefID)
+            Dim acctPay As New APClasses.AccountPaymentCollection(DT.connectionString, DT.URL, DT.ConnectionType, gUsr.RefID)
+            Dim clAcct As New APClasses.ClientAccountCollection(DT.connectionString, DT.URL, DT.ConnectionType, gUsr.RefID)
             Dim payItem As New PaymentItem(DT.connectionString, DT.URL, DT.ConnectionType, gUsr.RefID)
 
             clAcct.APBasis = curPayment.APBasis

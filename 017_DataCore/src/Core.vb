@@ -39,6 +39,17 @@ Public Class Core
         UnitAccount = 5
         Contact = 6
         Employee = 7
+    ' Names the 005 (Caliber) files use.
+    TDClient = 8
+        ' Names the 005 (Caliber) files use.
+        Clients = Client
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        Groups = Group
+        Units = Unit
+        ' Names the program (005) uses (BM = the business-model object of that level).
+        BMClient = Client
+        BMGroup = Group
+        BMUnit = Unit
     End Enum
 
     ''' <summary>

@@ -203,6 +203,10 @@ Public Class Units
             ByUnit = UnitNumber
             ID = LotNumber
             ByGrouping = LotNumber
+            ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+            Lot = LotNumber
+            ExternalID = 7
+            SeqNo = 8
         End Enum
 
         Public Enum SortDirections

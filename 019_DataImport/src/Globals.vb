@@ -146,6 +146,15 @@ Public Module Globals
 		AutoReconciliation
 		PostingCodes
 		MCBBillingRecords
+		' Names the 005 (Caliber) files use.
+		BillingRecord = BillingRecords
+		' The ACH definitions import the main window (005 frmMain) opens.
+		ACHDefinitions = 13
+	    ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+	    PostingCodeMaster = PostingCodes
+	    OwnerLot = 14
+		' Names the program (005) uses.
+		Associations = 15
 	End Enum
 
 	Public Enum TransformTypes

@@ -40,6 +40,18 @@ Public Class ImportDefinition
     Private mYear As Integer = 0
     Private mBudgName As String = ""
 
+    Public Sub New()
+    End Sub
+
+    ''' <summary>
+    ''' The definition saved under importDefinitionId (LoadProcess reads it). Like Import(dc), it
+    ''' makes core the module's gCore.
+    ''' </summary>
+    Public Sub New(core As DataCore.Core, importDefinitionId As Integer)
+        gCore = core
+        mImportDefinitionID = importDefinitionId
+    End Sub
+
     Property Year() As Integer
         Get
             Year = mYear

@@ -18,7 +18,10 @@ namespace IntegrationUtils
             checking = 0,
             savings = 1,
             cd = 2,
-            ira = 3
+            ira = 3,
+            // Names the 005 (Caliber) files use.
+            CDs = cd,
+            MoneyMarket = 4,
         }
         public string MgmtCoName { get; set; }
         public string MgmtCoTaxID { get; set; }

@@ -10,7 +10,14 @@ namespace Caliber.Exceptions
     {
         Critical = 1,  //MUST be fixed, can never be saved or posted.
         Warning = 2,   //SHOULD not be be saved, can still be saved or posted.
-        Info = 3       //WARNING to user, can proceed without fixing.
+        Info = 3,      //WARNING to user, can proceed without fixing.
+        // The name the invoice payment form (005) gives Critical.
+        Severe = Critical,
+        // The names the invoice entry form (077) gives the levels: what blocks processing, what an
+        // administrator may override, and what only the error's roles (or a manual override) may.
+        ProcessingErrors = Critical,
+        AdminOverride = Warning,
+        NonAdminOverride = Info
     }
 
     /// <summary>

@@ -58,6 +58,9 @@ Public Class ArcStep
         MgmtCo = 0
         Board
         Homeowner
+        ' Names the 005 (Caliber) files use.
+        Management = MgmtCo
+        LeaseUp = 3
     End Enum
 
 #End Region

@@ -123,6 +123,13 @@ Partial Public Class DJDataGridView
         End Set
     End Property
 
+    ''' <summary>
+    ''' The designer's name for whole-row selection, which SelectionMode holds as True.
+    ''' </summary>
+    Public Enum ESelectionMode
+        FullRow = 1
+    End Enum
+
     Public Property AllowUserToOrderColumns As Boolean
         Get
 

@@ -38,6 +38,8 @@ Public Class Approval
         AP = 0
         Manager = 1
         Board = 2
+        ' The AP department as the memorized invoices form (005) names it.
+        APDept = AP
     End Enum
 
     Public Property ApprovalID As Integer

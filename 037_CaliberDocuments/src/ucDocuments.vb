@@ -26,6 +26,8 @@ Public Class ucDocuments
         Top
         Bottom
         None
+    ' Names the 005 (Caliber) files use.
+    Internal = 3
     End Enum
     Private WithEvents bwLoad As System.ComponentModel.BackgroundWorker
     Private mDS As DataSet

@@ -53,12 +53,23 @@ Public Class Enums
         All = 0
         ACHOnly = 1
         NonACHOnly = 2
+    ' Names the 005 (Caliber) files use.
+    AllRecipients = All
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        Both = All
+        NonACH = NonACHOnly
+        OnlyACH = ACHOnly
     End Enum
 
     ''' <summary>How xNullFunctions returns a missing value: RETURNDEFAULT gives the type's default (dir 0), RETURNSQL the SQL literal form (dir 1).</summary>
     Public Enum xNULLRETURNTYPE
         RETURNDEFAULT = 0
         RETURNSQL = 1
+    End Enum
+
+    ''' <summary>The read direction of the xNull functions under the name the 005 (Caliber) coupon layout passes: Zero reads a value (dir 0).</summary>
+    Public Enum NullReturnStyle
+        Zero = xNULLRETURNTYPE.RETURNDEFAULT
     End Enum
 
     ''' <summary>What a bank lockbox line carries (LockboxRecords.BankDataType): a check, or a coupon/payment line.</summary>
@@ -98,6 +109,8 @@ Public Class Enums
         AnyBoardMember = 0
         ArchitecturalGroupMember = 1
         Individual = 2
+        ' Names the 005 (Caliber) files use.
+        SelectOneBoard = Individual
     End Enum
 
     Public Enum ARC_ExpiryActions
@@ -154,6 +167,13 @@ Public Class Enums
         BoardApproval = Board_Approval
         Checklist = PlaceHolderStep
         Action = PlaceHolderStep
+        ' Names the 005 (Caliber) files use.
+        Approval = Board_Approval
+        Financial_Subordination = 7
+        Receive_Conditions_of_Approval = 8
+        Record_Letter = 9
+        Send_Conditions_of_Approval = 10
+        Set_Conditions_of_Approval = 11
     End Enum
 
     Public Enum AccountRequestStatuses
@@ -161,6 +181,13 @@ Public Class Enums
         UnderReview = 1
         Completed = 2
         Rejected = 3
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        InProgress = UnderReview
+        Pending = Open
+        RequestCompleted = Completed
+        RequestRejected = Rejected
+    ' Names the 005 (Caliber) files use.
+    New_Request = 4
     End Enum
 
     Public Enum AccountingRequestTypes
@@ -177,6 +204,27 @@ Public Class Enums
         PickUp = 8
         PickUpCancel = 9
         RISK = 10
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        AREntryChange = Correction
+        reversed = Reversal
+        RecordANewEntry = NewEntry
+        RecordACorrection = Correction
+        RecordARefund = Refund
+        RecordAReversal = Reversal
+        FullReversal = 11
+        PartialReversal = 12
+        FieldCorrection = 13
+        CheckTracerOrStopPayment = 14
+        Other = 15
+    ' Names the 005 (Caliber) files use.
+    Correct = 16
+    Dishonored_Return = 17
+    Dispute_Request = 18
+    Entry = 19
+    Modifiication_Request = 20
+    Return_Receipt_Request = 21
+    Reversal_Request = 22
+    Reverse = 23
     End Enum
 
     Public Enum AddressTypes
@@ -221,6 +269,38 @@ Public Class Enums
         ' Names the invoice entry part (024) uses: those that name a member above are joined to it.
         Bank_Mutual_Service_Pay = CAB_MOH_MutualPay
         DalviTec = 17
+        ' Names the 005 (Caliber) files use.
+        AllianceBank = Alliance
+        AmericanAgCreditBank = 19
+        ColumbiaBank = 20
+        FNBO = 21
+        MutualPay = CAB_MOH_MutualPay
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        Alliance_Association_Bank = Alliance
+        Columbia_Bank = ColumbiaBank
+    ' Names the 005 (Caliber) files use.
+    AllianceAssociationBank = 22
+    AmericanBankersAssociation = 23
+    CENTRASTATE = 24
+    CitiBank = 25
+    PinPoint = 26
+    Truist = 27
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        ConnectLive = 28
+        DataVault = 29
+        ELMENIAIntegration = 30
+        TALBEROIntegration = 31
+        UnivestIntegration = 32
+        ' The names the 005 forms (g4's) give these banks.
+        AllianceOne = Alliance
+        BankIntegration = AdvancedBankingIntegrationPartner
+        QUAVENO_Wheelhouse = QUAVENO
+        BayBanks = 33
+        ' Names the 005 (Caliber) files use.
+        CITBank = 34
+        FNB = 35
+        TALBERO = TALBEROIntegration
+        USAA = 36
     End Enum
 
     Public Enum AdvancedIntegrationCredentialTypes
@@ -229,6 +309,11 @@ Public Class Enums
         AIMOOClientSecret = 2
         AIMOOPaymentType = 3
         Url = 4
+        ' The names the 005 forms (g4's) give these credentials.
+        BaseUrl = Url
+        ClientID = AIMOOClientID
+        ClientSecret = AIMOOClientSecret
+        EnableVendorPayPaymentMethod = 5
     End Enum
 
     Public Enum AlertEventTypes
@@ -571,6 +656,39 @@ Public Class Enums
         NoAccountMatchOnLockboxRefNumber = 388
         PaymentReturned = 389
         TaskNotProcessed = 390
+        ' The names the main window (005 frmMain) raises these alerts under, and its eBmail events.
+        ev_SystemMessage = GlobalMessage
+        ev_BankAccountBalanceThresholdCrossed = AccountBalanceThreshold
+        eBmailCreated = 391
+        eBmailProcessListener = 392
+        ' Names the 005 (Caliber) files use.
+        ACHBankNotice = 393
+        ArchitecturalSent = 394
+        ArchitecturalSentToManagementCompany = 395
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        GLEntriesPosted = GLEntryPosted
+        NewCorrectionRequest = CorrectionRequest
+        NewCorrectionRequest_Resolved = CorrectionRequestUpdated
+        NewNewEntryRequest = NewEntryRequest
+        NewNewEntryRequest_Resolved = NewEntryRequestUpdated
+        NewRefundRequest_Resolved = RefundRequestUpdated
+        NewReversalRequest = ReversalRequest
+        NewReversalRequest_Resolved = ReversalRequestUpdated
+        NewReviewRequest = ReviewRequest
+        NewReviewRequest_Resolved = ReviewRequestUpdated
+        RequestResolved = AccountingRequestResponse
+        AREntryReceipt = 396
+        NewRefundApprovalNeeded = 397
+    ' Names the 005 (Caliber) files use.
+    ARTransaction = 398
+    GeneralLedgerMovement = 399
+    MessageArrived = 400
+    Reconciliation = 401
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        Invoice_AP_Approval_Requested = 402
+        Invoice_Board_Approval_Requested = 403
+        Invoice_Manager_Approval_Requested = 404
+        Invoice_Ready_to_Pay = 405
     End Enum
 
     Public Enum AlertGatewayTypes
@@ -647,6 +765,13 @@ Public Class Enums
         CheckImage = 19
         PostChargebacks = 20
         ReportID = 21
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        AccountRequest = AccountingRequest
+        AccountRequestResponse = AccountingRequestResult
+        Request = AccountingRequest
+    ' Names the 005 (Caliber) files use.
+    Caliber = 22
+    ManualEntry = 23
     End Enum
 
     Public Enum AppliedPaymentSorting
@@ -655,6 +780,13 @@ Public Class Enums
         yOldestToNewest = DateThenPostingCode
         ' Names the BelteLin (070) files use.
         PrecedencePlusDate = 2
+        ' Names the 005 (Caliber) files use.
+        PostingDate = DateThenPostingCode
+        Precedence = PostingCodeThenDate
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        OldestFirst = yOldestToNewest
+        ' Names the 005 (Caliber) files use.
+        None = 3
     End Enum
 
     Public Enum ArcStepActions
@@ -685,6 +817,45 @@ Public Class Enums
         ClearedStepAction = 20
         BoardRejection = 21
         HomeownerUploadComplete = 22
+        ' Names the 005 (Caliber) files use.
+        AddAlert = 23
+        AddEmail = 24
+        AddFollowUp = 25
+        AddLetter = 26
+        AddNote = 27
+        ApplyFeeTemplate = 28
+        AssessFeeStep = 29
+        BoardApproved = BoardApproval
+        ChangeStatus = 31
+        Clear_Printed_Letter = 32
+        ClearedVotes = 33
+        CompleteStep = CompletedStep
+        CompletedDocUpload = 35
+        CompletedStep = 36
+        Create_Email_Letter = 37
+        Create_Printed_Letter = 38
+        Create_Refund_Transaction = 39
+        CreatedProcess = Created
+        EmailSent = 41
+        EmailedTemplate = EmailedLetter
+        FeeAssessed = FeeCharged
+        NoteAdded = 44
+        PMAPrint = 45
+        PrintCustomTemplate = 46
+        PrintStandardTemplate = 47
+        PrintedLetter = PrintedTemplate
+        ReadyToEmailDocument = 49
+        ReadyToEmailTemplate = 50
+        Receive_Letter = 51
+        Record_Start_Date = 52
+        ScheduleTask = 53
+        SetTaskDueDate = 54
+        Set_Attached_Document = 55
+        Set_Building_Approval = 56
+        UpdateInformation = 57
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        Email = 58
+        Print = 59
     End Enum
 
     Public Enum ArchitecturalActions
@@ -705,6 +876,20 @@ Public Class Enums
         UnSubmittedRequiredItem = 10
         ReadyToPrintDocument = 11
         PrintedDocument = 12
+        ' Names the 005 (Caliber) files use.
+        AddNote = 13
+        ArchitecturalDocumentReady = ReadyToPrintDocument
+        ArchitecturalDocumentSent = 15
+        ArchitecturalLetter = ReadyToSendLetter
+        ArchitecturalLetterPrinted = PrintedLetter
+        Documents_Opened = 18
+        LastPrint = 19
+        [Print] = 20
+        Review_Invoice = 21
+        StageAdvanced = AdvancedStage
+        StageChanged = 23
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        Letter = 24
     End Enum
 
     Public Enum AssetFieldTypes
@@ -724,6 +909,28 @@ Public Class Enums
         BillableAmountToBill = 13
         BillableLinkToUnit = 14
         MaterialQuantity = 15
+        ' Names the 005 (Caliber) files use.
+        BankingGLAccount = BankingGLAccountLinkID
+        BillableAmount = BillableAmountToBill
+        BillableDDL = 18
+        DateObject = 19
+        DateObject2 = 20
+        Dollar = 21
+        ReserveExpirationDate = ReserveExpiration
+        ' Names the 005 (Caliber) files use.
+        AllocationAmount = ReserveAllocation
+        AmountBill = BillableAmountToBill
+        Expiration = ReserveExpiration
+        GLAccount = BankingGLAccountLinkID
+        InterestRate = BankingInterestRate
+        LifeSpan = ReserveLifespan
+        LinkedToUnit = BillableLinkToUnit
+        MaturityDate = BankingMatureDate
+        Note = Notes
+        Quantity = MaterialQuantity
+        RemainingTime = ReserveRemainingTime
+        ReplacementCost = ReserveReplacementCost
+        StartDate = BankingBeginDate
     End Enum
 
     Public Enum AssetPrimaryTypes
@@ -731,6 +938,18 @@ Public Class Enums
         BillableAsset = 1
         ReserveAsset = 2
         MaterialAsset = 3
+        ' Names the 005 (Caliber) files use.
+        Real_Estate = 4
+    ' Names the 005 (Caliber) files use.
+    Banking = BankingAsset
+    Billable = BillableAsset
+    MaterialsAndSupplies = MaterialAsset
+    Reserves = ReserveAsset
+        ' Names the 005 (Caliber) files use.
+        Collateral = 5
+        Drawdown = 6
+        Fee = 7
+        Unit = 8
     End Enum
 
     ''' <summary>
@@ -751,6 +970,9 @@ Public Class Enums
         AccrualBasis = Accrual
         Accrual_Basis = Accrual
         AccruedBasis = Accrual
+    ' Names the 005 (Caliber) files use.
+    CashBased = Cash
+    GAP = Accrual
     End Enum
     ''' <summary>
     ''' These flags indicate assignment permissions for the membership of a user group.
@@ -807,6 +1029,17 @@ Public Class Enums
         BillingValue = -3
         RentalAmount = -4
         PercentBilling = -5
+        ' Names the 005 (Caliber) files use.
+        AmountXValue = 1
+        ByBillingValue = BillingValue
+        ByPercent = PercentBilling
+        ByRentalAmount = RentalAmount
+        EvenDistribution = EvenDist
+        Fixed_Amounts = Fixed
+        PercentOfTotalBillingRecords = 7
+        Post_Based_On_Percent_Of_Revenue = 8
+        SquareFoot = SQFT
+        [Static] = 10
     End Enum
 
     ''' <summary>Code representing a boolean indicator for whether to check calculate billing record</summary>
@@ -814,6 +1047,12 @@ Public Class Enums
         NextRun = 0
         AllUnits1 = 1
         Exceptions = 2
+        ' Names the 005 (Caliber) files use.
+        ItemsReport = 3
+        PrintAllTransactions = 4
+        PrintNextRun = NextRun
+        RecordPreview = 6
+        RunExceptions = Exceptions
     End Enum
 
     ''' <summary>
@@ -843,6 +1082,42 @@ Public Class Enums
         Corporate = CorporateAcct
         ' The report group form (089) keeps the violation (deed restriction) options to associations.
         DeedRestrictions = HOA
+        ' The company billing module the main window (005 frmMain) opens.
+        MCB = CompanyManagement
+        ' Names the 005 (Caliber) files use.
+        APartments = 10
+        CRM = 11
+        ModuleRental = Rental
+        Rentals = Rental
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        ClientMgmt = CompanyManagement
+        MultiUnitHome = 12
+        Residential = 13
+    ' Names the 005 (Caliber) files use.
+    ARModule = 14
+    PropertyManagement = 15
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        AP = 16
+        CVLEngine = 17
+        CalPM = 18
+        CorporateAccounting = CorporateAcct
+        Funds = 19
+        HomeOwners = HOA
+        RentalManagement = Rental
+        iArchitect = 20
+        iManagementCo = CompanyManagement
+        iRentals = Rental
+        mmCorporateDiv = Corporate
+        ' The rental (tenant) module under the name the main window (005 frmMain) checks.
+        ResidentialProperty = Rental
+        ' More names the 005 forms (g4's) give the modules.
+        EMM_CORPACCT = CorporateAcct
+        InvoiceProcessing = ProviderInvoice
+        Rents = Rental
+        ARMS = 21
+        ' Names the 005 (Caliber) files use.
+        IntegrateAccounting = 22
+        ModuleMortgageQM = 23
     End Enum
 
     ''' <summary>
@@ -872,6 +1147,11 @@ Public Class Enums
         OverwriteAccountNumber = 0
         MoveToPriorAccountNumber = 1
         MoveToAccountNumber2 = 2
+        ' Names the 005 (Caliber) files use.
+        MoveToPrior = MoveToPriorAccountNumber
+        Overwrite = OverwriteAccountNumber
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        SingleFS = 3
     End Enum
 
     ''' <summary>
@@ -912,11 +1192,46 @@ Public Class Enums
         GeneralLedgerClosingDate = GL
         ' Names the BelteLin (070) files use.
         Standard = 4
+        ' The names the main window (005 frmMain) gives the receivable and monthly closings.
+        Receivable = AR
+        Monthly = GL
+        ' Names the 005 (Caliber) files use.
+        ARClosed = 5
+        ApplyPayments = 6
+        Books = 7
+        EndOfDay = 8
+        Regular = 9
+        Success = 10
+        acAPClosing = AP
+        acARClosing = AR
+        acGLClosing = GL
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        ARClosing = AR
+        Accounts_Receivable = AR
+    ' Names the 005 (Caliber) files use.
+    ARClose = 11
+    A_RClosed = 12
+    Applications = 13
+    MGLClosing = 14
+    Month = 15
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        Central = 16
+        MonthEnd = 17
+        ' More names the 005 forms (g4's) give the closings.
+        ARSettlement = AR
+        Accounting = GL
     End Enum
 
     ''' <summary>
     ''' This enumeration contains the various connection types that can be applied to a client.
     ''' </summary>
+    ''' <summary>
+    ''' Who builds an AR transaction from a data row (Common_Objects.ARTransaction(dr, calledFrom)).
+    ''' </summary>
+    Public Enum CalledFrom
+        APCheckPrinting = 1
+    End Enum
+
     Public Enum ConnectionTypes
         ''' <summary>
         ''' None is last (5), so an uninitialised ConnectionTypes value reads as WebServiceOnly.
@@ -975,6 +1290,18 @@ Public Class Enums
         iSQLServer = DirectOnly
         ' Names the BelteLin (070) files use.
         SQLAuthentication = 6
+        ' The names the main window (005 frmMain) gives the connection kinds.
+        DirectDBAccess = DirectOnly
+        TwoTierFatClient = DirectOnly
+        WebServiceAccess = WebServiceOnly
+        ThreeTierThinClient = WebServiceOnly
+        CaliberDataService = BinaryService
+        BinaryWebServiceAccess = BinaryFirstThenWebService
+        Other = None
+        ' Names the 005 (Caliber) files use.
+        Unknown = 7
+        ' The AP check printing wrapper's (041 OldWrapper) type before a constructor sets one.
+        Dummy = None
     End Enum
 
     ''' <summary>
@@ -995,6 +1322,12 @@ Public Class Enums
         MailToClientAddress = C
         MailBillToClientCC = X
         FaxToClientAddress = F
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        Both = 5
+        CouponOnly = 6
+        Excluded = 7
+        Foreign = 8
+        MailOnly = 9
     End Enum
 
     ''' <summary>
@@ -1016,6 +1349,28 @@ Public Class Enums
         xFourAcross = 7
         xThreeAcross = 8
         xTwoAcross = 9
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        FiveSeven = 10
+        FourByTwelve = 11
+        FourSeven = 12
+        FullSheet = 13
+        Medium = 14
+        Side = 15
+        Standard = 16
+        ThreeByNine = 17
+        ThreeByTwelve = 18
+        ThreeSeven = 19
+    ' Names the 005 (Caliber) files use.
+    CouponBookHalf = 20
+    LargeWithStub = 21
+    Letter = 22
+        ' Names the 005 (Caliber) files use.
+        A4 = 23
+        LargeCoupon = Large
+        SmallCoupon = Small
+        SmallCouponWithStub = SmallWithStub
+        Stub = 24
+        UnitedStates = 25
     End Enum
 
 
@@ -1089,6 +1444,51 @@ Public Class Enums
         SouthDataStylePAN = 54
         SouthDataStylePanAlt = 55
         SouthDataStyleQrCode = 56
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        BAC = 57
+        BankACount = 58
+        BankAcount8PageNothingUnder3 = 59
+        BankAcount8PageStatement = 60
+        Cass = 61
+        FabPearl_IraCoupon = 62
+        Gravic = 63
+        MailbyAccount = 64
+        Nemont = 65
+        OptimalMailers = 66
+        OptimalOutput = 67
+        OptimalOutsourcingAdvanced = 68
+        PDF = 69
+        PPPStatements = 70
+        PagePerPage = 71
+        SonoranBAM08011CP = 72
+        SonoranBAM8006 = 73
+        SonoranBankStatements = 74
+        SonoranBankStatements1CPStatements = 75
+        SonoranBankStatementsAI = 76
+        SonoranBankStatementsScheduledPayments = 77
+        SouthDataACS = 78
+        SouthDataAlternateOutput = 79
+        SouthDataAlternateQrCodeOutput = 80
+        SouthDataLexcom = 81
+        SouthDataMelissa = 82
+        SouthDataQrCodeOutput = 83
+        SouthDataXMLOutput = 84
+        Standard = 85
+        StateGovernment = 86
+        Sungard = 87
+        Universal = 88
+        WebROC = 89
+    ' Names the 005 (Caliber) files use.
+    BBTCloud = 90
+    BankACountWorkFiles = 91
+    BriteCount = 92
+    OptimalOutsourcingVendor = 93
+    PPPPanini = 94
+    PPPlain = 95
+    Panini = 96
+    PaniniVendor = 97
+    SDStatement = 98
+    SDStatementIncVendorAuth = 99
     End Enum
 
     ''' <summary>
@@ -1117,6 +1517,27 @@ Public Class Enums
         None = cfNone
         Telephone
         OptionList
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        Int = [Integer]
+        Str = Text
+        Dec = 8
+        Money = 9
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        DateField = [Date]
+        [Decimal] = Dec
+        Number = Int
+        TextBox = Text
+        _DateTime = [Date]
+        _Decimal = Dec
+        _Integer = [Integer]
+        _String = Text
+        _YesNo = [Boolean]
+        ' Names the 005 (Caliber) files use.
+        Amount = Money
+        LargeText = 10
+        Notation = 11
+        SmallText = Text
+        YesNo = [Boolean]
     End Enum
 
     ''' <summary>
@@ -1152,6 +1573,13 @@ Public Class Enums
         ClientPortal_Contact
         ClientPortal_Member
         Owner ' the start value the central disbursing globals (022) give before the site's type is read
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        ARTrust = 8
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        ASPCopy = 9
+        ASPOneBank = 10
+        CaliberASPMultiUser = 11
+        CaliberASPSingleUser = 12
     End Enum
 
     ''' <summary>
@@ -1170,6 +1598,39 @@ Public Class Enums
         CompanyMgmtHome
         CompanyMgmtGroup
         CompanyMgmtClientAccount
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        Accounts = Account
+        MainAccount = Account
+        ClientDashboard = Client
+        Clients = Client
+        Company = CompanyMgmtHome
+        CorporateAccountingClientDashboard = CompanyMgmtClientAccount
+        MGMTCompanyClient = CompanyMgmtClientAccount
+        MGMTCompanyGroup = CompanyMgmtGroup
+        Divisions = Division
+        Groups = Group
+        ucGroup = Group
+        RentalAccounts = RentalGroup
+        RentalGroups = RentalGroup
+        _Home = Home
+        Tasks = 10
+    ' Names the 005 (Caliber) files use.
+    AcctHome = 11
+    ClientHome = 12
+    Contacts = 13
+    DivTasks = 14
+    DivisionHome = 15
+    GroupHome = 16
+    YourWOModule = 17
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        DailyOps = 18
+        MGMTGroup = CompanyMgmtGroup
+        ParentCompany = 19
+        _Account = Account
+        _Client = Client
+        ' The names the main window (005 frmMain) gives the company management dashboards.
+        CompanyManagement = CompanyMgmtHome
+        ClientManagement_COMgmt = CompanyMgmtClientAccount
     End Enum
 
 
@@ -1244,6 +1705,8 @@ Public Class Enums
         [Short]
         ' The sign-in sheet (089) dates by a chosen date.
         DateSelected
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        Today = 3
     End Enum
 
     ''' <summary>
@@ -1274,6 +1737,57 @@ Public Class Enums
         SpecialInstruction
         TimeframeDefinitionChange
         Unlock
+        ' Names the 005 (Caliber) files use.
+        ChargeFee = 19
+        EmailStatement = 20
+        FeeCharged = Fined
+        Letter = 22
+        LetterMassGenerated = 23
+        LetterNeedsPrinting = ReadyToSendLetter
+        LetterPrinted = PrintedLetter
+        PrintStatement = 26
+        SendStatement = 27
+        StageAdvanced = AdvancedStage
+        StatementMassEmailed = 29
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        AccountNotes = 30
+        AccountStatement = 31
+        AccountStatementCreated = 32
+        AccountStatementReprinted = 33
+        AddToArchive = 34
+        AdvanceStage = AdvancedStage
+        Approval = 35
+        EmailedStatement = StatementEmailed
+        FeeAssessed = FeeCharged
+        Late_Notice = 36
+        LetterCreated = 37
+        LetterResent = 38
+        Manual_stage = 39
+        MonetaryCharge = 40
+        Notification = 41
+        Payoff_Statement_Generated = 42
+        Print = 43
+        PrintAccountStatement = 44
+        PrintDocument = 45
+        PrintLetter = 46
+        PrintedDocument = 47
+        PrintedStatement = StatementPrinted
+        Process = 48
+        ReprintAccountStatement = 49
+        ReprintAccountStatementACH = 50
+        ReprintLetter = ReprintedLetter
+        ReprintStatement = ReprintedStatement
+        ResendLetter = 51
+        Stage_Change = 52
+        Statement = 53
+        StatementDue = 54
+        StatementPaid = 55
+        StatementSent = 56
+        Statement_Generated = 57
+        Statement_Generated_Lender_Paid = 58
+        Statement_email = 59
+        TemporaryActivateProcess = 60
+        Trust_Form_Letter = 61
     End Enum
 
     ''' <summary>
@@ -1284,6 +1798,8 @@ Public Class Enums
         TotalOpenAmount = 1
         ' Names the Common_Objects files use that no member above stands for.
         Fixed = 2
+        ' Names the 005 (Caliber) files use.
+        TotalAmount = TotalOpenAmount
     End Enum
 
     Public Enum DelinquencyEditModes
@@ -1308,6 +1824,17 @@ Public Class Enums
         UseSpecified = 1
         ' The name the delinquency items (002) give the option that posts fees to the specified cost center.
         InheritFromTransactions = UseSpecified
+        ' Names the 005 (Caliber) files use.
+        SpecifiedCostCenter = UseSpecified
+    ' Names the 005 (Caliber) files use.
+    Specific = UseSpecified
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        AlwaysUsePrimaty = 2
+        None = 3
+        Same_Cost_Center_As_Transaction = UseCharge
+        UseSingleCostCenter = UseSpecified
+        ' Names the 005 (Caliber) files use.
+        UseCostCenter = UseCharge
     End Enum
 
     Public Enum DelinquencyListSortTypes
@@ -1327,6 +1854,8 @@ Public Class Enums
         UnitName = lastname
         NextDateToBill = 7
         Status = 8
+    ' Names the 005 (Caliber) files use.
+    AcctNum = accountnumber
     End Enum
 
     Public Enum DelinquencyMailingTypes
@@ -1346,11 +1875,16 @@ Public Class Enums
         Owner = Certified
         Unit = Certified
         Unknown = -1 ' a batch item whose mailing type is not yet known
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        ArmIntroductoryLetter = 5
+        NonArmIntroductoryLetter = 6
     End Enum
 
     Public Enum DelinquencyStatuses
         Open = 0
         Closed = 1
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        Inactive = 2
     End Enum
 
     Public Enum DeliveryMethods
@@ -1366,6 +1900,20 @@ Public Class Enums
         PDFtoEmail = Email
         EmailAndMail = Both
         Brisk = 4
+        ' Names the 005 (Caliber) files use.
+        EmailNotificationOnly = 5
+        [Print] = 6
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        Printer = [Print]
+        Coding = 7
+        Fax = 8
+        ISPMB = 9
+    ' Names the 005 (Caliber) files use.
+    Postal = Mail
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        EmailAndPrint = Both
+        ' No delivery chosen yet (005 forms).
+        NotSet = None
     End Enum
 
     ''' <summary>
@@ -1375,6 +1923,13 @@ Public Class Enums
     Public Enum DepositTypes
         AR = 0
         GL = 1
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        Adjustment = 2
+        DepositTypeAR = AR
+        DepositTypeGL = GL
+        Deposit_t = 3
+        Receipt = 4
+        GeneralLedger_t = GL
     End Enum
 
     ''' <summary>
@@ -1386,6 +1941,11 @@ Public Class Enums
         OtherDB
         FileSystem
         Docuware
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        Caliber = CaliberDB
+        Folders = FileSystem
+        LocalFolder = FileSystem
+        Other = OtherDB
     End Enum
 
 
@@ -1401,6 +1961,12 @@ Public Class Enums
         DocMergeWord = Word
         DocMergePDF = PDF
         DocMergeAttachWord = PDF + 1
+        ' Names the 005 (Caliber) files use.
+        ExcelVersion2007 = 3
+    ' Names the 005 (Caliber) files use.
+    HTML = 4
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        EMAIL = 5
     End Enum
 
 
@@ -1432,6 +1998,12 @@ Public Class Enums
         StatementEmails = 1
         ' The email alert report's (089) value before a type is given.
         NA = -1
+        ' The names the report lists (EmailFormsLibrary frmEmailReports) are opened with:
+        ' statement emails from the AR menu, earlier alert emails from the hierarchy.
+        ar_Statement = 1
+        PreviousEmailReports = 0
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        Statements = StatementEmails
     End Enum
 
     ''' <summary>
@@ -1442,6 +2014,8 @@ Public Class Enums
     Public Enum EmailTypes
         Personal
         Work
+        ' The plain address kind (005 forms).
+        Normal = Personal
     End Enum
 
     ''' <summary>
@@ -1469,6 +2043,8 @@ Public Class Enums
     Public Enum ErrorMessageTypes
         Database
         Exception
+        ' Names the 005 (Caliber) files use.
+        NOTREPORTSPECIFIC = 2
     End Enum
 
     ''' <summary>
@@ -1483,6 +2059,9 @@ Public Class Enums
         ' Names the report files (089) use.
         DelinquencyException = [Delinquency]
         BillingException = [Billing]
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        AccountException = 4
+        LateFee = 5
     End Enum
 
     Public Enum FTPEncryptionTypes
@@ -1513,6 +2092,18 @@ Public Class Enums
         None = NoChange : Idle = NoChange : VIEW_STATE = NoChange : fsBrowse = NoChange : NotInEditMode = NoChange : Loaded = NoChange
         Edit = Modified : Editing = Modified : Edited = Modified : InEditMode = Modified : Dirty = Modified : Updating = Modified
         Creating = [New] : InAddMode = [New] : Delete = Deleted
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        NoState = NoChange
+        States_Browse = NoChange
+        Unchanged = NoChange
+        States_Edit = Modified
+        Update = Modified
+        States_NewRecord = [New]
+        Save = 4
+    ' Names the 005 (Caliber) files use.
+    addState = Creating
+    editState = Edit
+    nulState = None
     End Enum
 
     Public Enum Frequencies
@@ -1533,6 +2124,11 @@ Public Class Enums
         CurrentYear = 1
         PastXMonths = 2
         XMonths = PastXMonths
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        All = AllHistory
+        Months = PastXMonths
+        NumberOfMonth = PastXMonths
+        YTD = CurrentYear
     End Enum
 
     ''' <summary>
@@ -1549,6 +2145,8 @@ Public Class Enums
         Liability = 0
         WorkersCompensation = 1
         OfficersAndDirectors = 2
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        WorkersComp = WorkersCompensation
     End Enum
 
     ''' <summary>
@@ -1559,6 +2157,10 @@ Public Class Enums
         Day
         Year
         Annual = Year ' the name the interest process (002) uses
+        ' Names the 005 (Caliber) files use.
+        Annually = Year
+        Daily = Day
+        Monthly = Month
     End Enum
 
     Public Enum InterestProcessErrorTypes
@@ -1568,6 +2170,17 @@ Public Class Enums
         <Description("Processing")> Processing
         <Description("General SQL")> SQLError
         <Description("Other")> Other
+        ' Stages of the interest process the main window (005 frmMain) reports.
+        <Description("Run Interest Process")> RunInterestProcess
+        <Description("Auto Application")> AutoApplication
+        ' Names the 005 (Caliber) files use.
+        ARPostingError = 8
+        ARTransactionInterestError = 9
+        DataError = 10
+        SystemException = 11
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        AutoAppError = 12
+        InterestCalc = 13
     End Enum
 
     Public Enum InvoiceActionTypes
@@ -1619,6 +2232,37 @@ Public Class Enums
         AwaitingMgrApproval = 16
         AwaitingBoardApproval = 17
         ShowAll = 18
+        ' Names the 005 (Caliber) files use.
+        AwaitingManagerApproval = AwaitingMgrApproval
+        ManagerApproved = MgrApproved
+        PaidInFull = FullyPaid
+        PartialPayment = PartiallyPaid
+        PostedToAP = 23
+        Unknown = 24
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        Approved = 25
+        ChargeBack = 26
+        PrelimInvoice = 27
+        PromisedToPay = 28
+        Scheduled = 29
+        ' Names the 005 (Caliber) files use.
+        CONFIRM = 30
+        CONTACT = 31
+        INVOICE = 32
+        NEW_ = 33
+        NO_CONTACT = 34
+        POTENTIAL = 35
+        PRINT = 36
+        PRINTED = 37
+        PROOFING = 38
+        PROOFING2 = 39
+        RECAP = 40
+        REQUEST = 41
+        SEND = 42
+        TODO = 43
+        TO_PAGES = 44
+        UNPROCESSED = 45
+        VERIFY = 46
     End Enum
 
 
@@ -1629,6 +2273,16 @@ Public Class Enums
         Check = 0
         ePayment
         Coupon
+        ' Names the 005 (Caliber) files use.
+        CheckImageFrontPayment = 3
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        ARCheck = Check
+        CheckImage = CheckImageFrontPayment
+        Remittance = 4
+    ' Names the 005 (Caliber) files use.
+    Item = 5
+        ' The check front the lockbox process keeps (005 forms).
+        CheckFrontLockboxProcessDocument = Check
     End Enum
 
 
@@ -1664,6 +2318,17 @@ Public Class Enums
         PacificPremierAutomated = 22
         CustomOutput = 23
         RevoPay = 24
+        ' Outputs the validation jobs of the main window (005 frmMain) choose from.
+        STANDARD = CaliberDefault
+        CUSTOMFILE = CustomOutput
+        PrintDesk = 25
+        CaliberXMLBeta = 26
+        TrackITFlexForm = 27
+        BANK = 28
+        ' Names the 005 (Caliber) files use.
+        Custom_File = CustomOutput
+    ' Names the 005 (Caliber) files use.
+    RealPageF1 = 29
     End Enum
 
     ''' <summary>
@@ -1686,6 +2351,12 @@ Public Class Enums
         RealPage = 12
         UnionBank = 13
         credjoy = 14
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        Banking = BankFile
+        Jenark = 15
+        None = 16
+    ' Names the 005 (Caliber) files use.
+    Alliance = 17
     End Enum
 
     ''' <summary>
@@ -1698,6 +2369,8 @@ Public Class Enums
     Public Enum LogEntryTypes
         Action = 0
         ErrorItem = 1
+        ' The name the main window's log (005 frmMain) gives an error entry.
+        ERR = ErrorItem
     End Enum
 
     ''' <summary>
@@ -1737,6 +2410,8 @@ Public Class Enums
         <Description("Ready to Post")> ReadyToPost
         Posted
         Cancelled
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        Pending = PendingReview
     End Enum
 
 
@@ -1744,6 +2419,13 @@ Public Class Enums
         Invoice
         Payment
         <Description("Non-Billable")> NonBillable
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        AR_Payment = Payment
+        AR_Fee = 3
+        AR_Interest = 4
+        ' The ledger sides of the company billing entries (005 frmMCBTransactionAccount): invoices are debits, payments credits.
+        Debit = Invoice
+        Credit = Payment
     End Enum
 
     Public Enum MMContactDefaultTypes
@@ -1763,6 +2445,9 @@ Public Class Enums
         GoogleMaps = 0
         OriginalMaps = 1
         NoMap = 2
+        ' The names the mapping settings (005 frmMappingTypes) use.
+        CaliberMaps = OriginalMaps
+        FTP = 3
     End Enum
 
     ''' <summary>
@@ -1784,6 +2469,19 @@ Public Class Enums
         ' Names the Common_Objects files use that no member above stands for.
         Letter
         Permit
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        Reprint = ReprintedWorkOrder
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        Letter_Sent = 9
+        ' The names the maintenance problem form (005 frmProblem) logs actions under.
+        Added = Created
+        StatusChanged = ChangedStatus
+        NextDeadline_Set = ChangedDeadline
+        LetterSent = Letter
+        Sent_Letter = Letter
+        SendingForPrinting = ReadyToSendWorkOrder
+        ' Names the 005 (Caliber) files use.
+        Closed = 10
     End Enum
 
     ''' <summary>
@@ -1805,6 +2503,13 @@ Public Class Enums
         Closed = 1
         Monitored = 2
         ServiceRequest = 3
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        Ahead = 4
+        Completed = 5
+        Manual = 6
+        ' Names the 005 (Caliber) files use.
+        Cancelled = 7
+        CancelledCancelled = Cancelled
     End Enum
 
     Public Enum MappingTypes
@@ -1814,6 +2519,21 @@ Public Class Enums
         SubGroup
         ' Names the Common_Objects files use that no member above stands for.
         Building
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        Assets = Asset
+        CommonAreas = CommonArea
+        MtSubGroup = SubGroup
+        SubGroup_MappingType = SubGroup
+        SubGroups = SubGroup
+        Unit_MappingType = Unit
+        Units = Unit
+        cAsset = Asset
+        cCommonArea = CommonArea
+        cSubGroup = SubGroup
+        cUnit = Unit
+        mtAsset = Asset
+        mtCommonArea = CommonArea
+        mtUnit = Unit
     End Enum
 
     Public Enum MaritalStatuses
@@ -1833,6 +2553,14 @@ Public Class Enums
         OriginalDateIgnoreClosedPeriods = 0
         OriginalDateRespectClosedPeriods = 1
         SpecifiedDate = 2
+        ' Names the 005 (Caliber) files use.
+        ChooseDate = SpecifiedDate
+        ClosingDate = OriginalDateRespectClosedPeriods
+        PostedDate = OriginalDateIgnoreClosedPeriods
+        ' The names the mass reversal options (005 forms) use.
+        OriginalPostingDates = OriginalDateIgnoreClosedPeriods
+        SpecificPostingDate = SpecifiedDate
+        LastClosingDate = 6
     End Enum
 
     ''' <summary>
@@ -1843,6 +2571,27 @@ Public Class Enums
         SecondOwner
         Entity
         Both
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        Name1 = FirstOwner
+        Name2 = SecondOwner
+        EntityName = Entity
+        Name1Only = 4
+        Name2Only = 5
+        Joint = 6
+        NotSet = 7
+        Both_First_Last = 8
+        First_First_Last = 9
+        Second_First_Last = 10
+        DefinedName = 11
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        Company = EntityName
+        DisplayName = DefinedName
+        None = NotSet
+        OneName = Name1Only
+        SecondName = Name2Only
+        ' The names the 005 forms give the owners' first names.
+        FirstName1 = FirstOwner
+        FirstName2 = SecondOwner
     End Enum
 
     ''' <summary>
@@ -1887,6 +2636,31 @@ Public Class Enums
         APVendor = Vendor
         APInvoice = Invoice
         DelinquencyNote = Delinquency ' the name the delinquency part (002) uses
+        ' Names the 005 (Caliber) files use.
+        AccountNote = 20
+        ArcAction = 21
+        ArchitecturalArbitration = 22
+        ArchitecturalRequest = Architectural
+        MaintenanceProblem = Maintenance
+        UnitAccountRental = 25
+        UnitGeneral = 26
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        Note = GeneralNote
+        ART = 27
+        ParkingPermit = 28
+        Transfer = 29
+        UnitPermit = 30
+    ' Names the 005 (Caliber) files use.
+    AP = 31
+    Accounting = 32
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        Account = UnitAccount
+        PrimaryContact = 33
+        VendorPrimary = 34
+        ' The names the maintenance problem and notes forms (005) use.
+        Problem = Maintenance
+        txtNote = GeneralNote
+        Toolbox = Miscellaneous
     End Enum
 
     ''' <summary>
@@ -1945,6 +2719,62 @@ Public Class Enums
         SavedUnchanged = NoChange
         Updated = Modified
         Dirty = Modified
+        ' Names the 005 (Caliber) files use.
+        AlteredObject = Modified
+        BeingEdited = Modified
+        Current = NoChange
+        Existing = NoChange
+        IsNew = [New]
+        NoState = NoChange
+        Normal = NoChange
+        Original = NoChange
+        Retrieved = NoChange
+        Undefined = Unknown
+        Update = Modified
+        eEditMode = Modified
+        eNewMode = [New]
+        eViewMode = NoChange
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        ModeEdit = Modified
+        ModeEditwithchanges = Modified
+        oChanged = Modified
+        oLoaded = NoChange
+    ' Names the 005 (Caliber) files use.
+    AddingNew = 5
+    AlreadyExists = 6
+    NA = 7
+    Saved = 8
+    UnInitialized = 9
+    Unstable_Unchanged = 10
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        New_Object = [New]
+        Untouched = NoChange
+        csDeletePendingSave = Deleted
+        csDirty = Modified
+        csNew = [New]
+        csUnchanged = NoChange
+        isDirty = Modified
+        osDeleted = Deleted
+        osNone = NoChange
+        osUnknown = Unknown
+        osUpdated = Modified
+        ' The name the main window (005 frmMain) gives an unchanged object.
+        Unchanged_Object = NoChange
+        ' More names the 005 forms (g4's) give these states.
+        Create = [New]
+        EditState = Modified
+        InsertState = [New]
+        SelectState = NoChange
+        Unloaded = Unknown
+        cDirty = Modified
+        cNew = [New]
+        fos_Uninitialized = Unknown
+        oNew = [New]
+        stClean = NoChange
+        stEdited = Modified
+        stNew = [New]
+        ' Names the 005 (Caliber) files use.
+        Detail = 11
     End Enum
 
     ''' <summary>
@@ -2144,6 +2974,107 @@ Public Class Enums
         Investor = 404
         ' Names the BelteLin (070) files use.
         Chargeback = 405
+        ' Names the 005 (Caliber) files use.
+        ACCT = 406
+        AccountContact = 407
+        ArcAction = 408
+        ArcPrintedDocument = 409
+        ArcRequest = 410
+        ArchArb = 411
+        Architectural_DOCUMENT = 412
+        CRMNote = 413
+        CaseInfo = 414
+        DelinquencyAction = 415
+        DelqInfo = 416
+        NOTE_ARCHITECTURAL = 417
+        PDOC_ACTN_LINK = 418
+        PrintLetterJobItem = 419
+        tblArchitectural = 420
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        Account = UnitAccount
+        Accounts = UnitAccount
+        MaintenanceProblem = Maintenance
+        Phones = Phone
+        eArchApp = Architectural
+        eDelinquency = Delinquency
+        eMainOrder = Maintenance
+        eViolation = Violation
+        BillingHistory = 421
+        DocManager = 422
+        Location = 423
+        [Property] = 424
+        Title = 425
+        tACCT = 426
+    ' Names the 005 (Caliber) files use.
+    ARType_Unit_Hidden = 427
+    CalBill = 428
+    ClientCoreClientContact = 429
+    ClientCoreContact = 430
+    ClientGL = 431
+    EscrowDoc = 432
+    EscrowDocTemplate = 433
+    LetterHeadDocument = 434
+    ObjOwner = 435
+    RootItem = 436
+    UnitCouponBookAccount = 437
+        ' The AP check printing wrapper (041 OldWrapper) logs its errors under this.
+        APCheckPrinting
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        ArchitecturalTemplateStage = 439
+        Company = 440
+        DelinquencyNote = 441
+        DelinquncyPdf = 442
+        FCTacctID = 443
+        Obligation = 444
+        PayableInvoice = Invoice
+        SalesClientContact = 445
+        iDivision = Division
+        otDelinquency = Delinquency
+        vClient = Client
+        vGroup = Group
+        ' More names the 005 forms (g4's) give these objects.
+        CaliberClient = Client
+        CaliberUser = User
+        MaintProblem = Maintenance
+        MaintenanceProblems = Maintenance
+        MtcProblem = Maintenance
+        Problem = Maintenance
+        MiscLetter = MiscellaneousLetters
+        UnitAccounts = UnitAccount
+        Units = Unit
+        Violations = Violation
+        ARReturns = 446
+        AccountDocuments = 447
+        AccountLetters = 448
+        InvoiceRead = 449
+        MANAGEMENTCO = 450
+        Primary = 451
+        Secondary = 452
+        VoiceRecords = 453
+        ' Names the 005 (Caliber) files use.
+        ACHPaymentPlan = 454
+        CaliberWebClientDocuments = 455
+        ClientAccount = 456
+        ClientHeader = 457
+        Client_Contact = ClientContact
+        Contacts = Contact
+        Coupon = 458
+        DirectoryClientContactSetting = 459
+        DirectoryContactSetting = 460
+        DirectoryListingClientContactOptions = 461
+        DirectoryListingContactOptions = 462
+        File = 463
+        GroupTypes = GroupType
+        Groups = Group
+        Loans = Loan
+        WebDoc = WebDocument
+        WebDocs = WebDocument
+        WebDocument_Generated_Bundle = 464
+        Web_Document = WebDocument
+        ctReportGen = 465
+        ' Names the AP invoice entry form and its line items control (077) use.
+        APInvoiceEntry = APInvoice
+        UserControl = 466
     End Enum
 
 
@@ -2193,6 +3124,10 @@ Public Class Enums
         ''' </summary>
         ALL ' To allow, but not count on, all options selected.
         Photo = 7
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        Checkboxes = 8
+        ' Names the 005 (Caliber) files use.
+        Entirely = ALL
     End Enum
 
     Public Enum OptionalSettingSecurity
@@ -2303,6 +3238,49 @@ Public Class Enums
         ElectronicReferenceCheck = 10
         Payment = 11
         RentsOwnerPortion = 12
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        Credit = 13
+        CreditPayments = 14
+    ' Names the 005 (Caliber) files use.
+    ACHIAT = 15
+    CentralDispersing = 16
+    CreditAdjustment = 17
+    NEFTADaily = 18
+    NEFTAMonthCheck = 19
+    NEFTAWeekCheck = 20
+    ThirdParty = 21
+    UnitAccountACH = 22
+        ' Names the program's (005) invoice payment forms use.
+        None = 23
+        ACH_Manual = 24
+        ACH_Transfer = 25
+        Electronic_Manual = 26
+        Electronic_Web = 27
+        International_Wire = 28
+        Letter_Of_Credit = 29
+        Wire_Overseas = 30
+        APM_Manual = 31
+        StopPay = 32
+        Crowd_Filed = 33
+        VoucherCheck = 34
+        ' More payment kinds the 005 forms (g4's) name.
+        Checks = -73
+        LegacyCheck = -74
+        EFT = -75
+        AvidPayments = -76
+        ACHPayment_AnylineOLB = -60
+        AvidFundsTransfer = -61
+        AvidPayCard = -62
+        CheckACS = -63
+        CheckQUAVENO = -64
+        EFTDraft = -65
+        ElectronicPayment = -66
+        FCC = -67
+        ManualCheckQUAVENO = -68
+        ManualEFT = -69
+        ManualWire = -70
+        VeltalixPayCard = -71
+        WireTransferDraft = -72
     End Enum
 
     Public Enum PaymentValidationCodes
@@ -2330,6 +3308,9 @@ Public Class Enums
     Public Enum PeriodClosingTypes
         Tiered
         SingleStep
+        ' Names the 005 (Caliber) files use.
+        AnyDateClosing = 2
+        MonthEndClosing = 3
     End Enum
 
 
@@ -2338,6 +3319,43 @@ Public Class Enums
         Maintenance
         Delinquency
         Architectural
+        ' Names the 005 (Caliber) files use.
+        ArcMap = Architectural
+        Commercial = 5
+        CriticalPath = 6
+        Main = 7
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        ComplianceMode = Compliance
+        MaintenanceMode = Maintenance
+        Normal = 8
+        Obligation = 9
+        UnitListOnly = 10
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        APTaxAccounts = 11
+        Architecture = Architectural
+        Arcs = Architectural
+        Asset = 12
+        Document = 13
+        FullPlatMap = 14
+        General = 15
+        IAQ = 16
+        Inspect = 17
+        Inspector = 18
+        Locations = 19
+        MaintenanceItems = Maintenance
+        MaintenanceMapping = 20
+        [Private] = 21
+        Process = 22
+        Properties = 23
+        [Public] = 24
+        Thunderbird = 25
+        Violation = Compliance
+        ViolationMapping = 26
+        Violations = Compliance
+        pmModeArchitectural = Architectural
+        pmModeCollections = Delinquency
+        pmModeDelinquency = Delinquency
+        pmModeJobsmith = 27
     End Enum
 
 
@@ -2382,6 +3400,33 @@ Public Class Enums
         AR = 2
         GL = 3
         Payments = Credit ' the name the interest process form (002) gives payment codes
+        ' Names the 005 (Caliber) files use.
+        AccountsReceivable = AR
+        CLC = 5
+        Charges = Charge
+        Debit = 7
+        Normal = 8
+        Payable = 9
+        Payment = Credit
+        RentCollection = 11
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        AP = 12
+        ARepay = 13
+        CreditOnly = 14
+        CreditRevenue = 15
+        DebitOnly = 16
+        InvoiceReference = 17
+        Miscellaneous = 18
+        [Return] = 19
+        zObjects = 20
+    ' Names the 005 (Caliber) files use.
+    Receivable = 21
+        ' More posting code kinds the 005 forms (g4's) name.
+        ValidCredit = Credit
+        Refund = 22
+        ' Names the 005 (Caliber) files use.
+        Expense = 23
+        SystemCode = 24
     End Enum
 
     Public Enum PrePopulateTypes
@@ -2413,6 +3458,10 @@ Public Class Enums
         MaintenanceProblem = 2
         Delinquency = 3
         Architectural = 4
+    ' Names the 005 (Caliber) files use.
+    PrintFromMiscellaneous = 5
+        ' A letter printed for no unit account (005 frmNFSWizard).
+        NotUnitAccount = None
     End Enum
 
     ''' <summary>
@@ -2433,6 +3482,16 @@ Public Class Enums
         CheckPrinting = Check
         Checks = Check
         Payment = Check
+    ' Names the 005 (Caliber) files use.
+    Statement = 6
+        ' Names the 005 (Caliber) files use.
+        Coupons = Coupon
+        Form1096 = Irs1096
+        Forms1095 = 7
+        Misc = Irs1099Misc
+        Nec = Irs1099Nec
+        form1099Misc = Irs1099Misc
+        form1099Nec = Irs1099Nec
     End Enum
 
     ''' <summary>
@@ -2459,6 +3518,17 @@ Public Class Enums
         AmericanInhouse = 7
         VclIntegritySystems = 8
         VclProthmanFilePrint = 9
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        ACT2 = 10
+        Alliance = 11
+        Direct = 12
+        Generic = 13
+        MailingDivison = 14
+        MultiService = 15
+        Signature = 16
+    ' Names the 005 (Caliber) files use.
+    BankACountWorkFiles = 17
+    PDF = 18
     End Enum
 
 
@@ -2470,6 +3540,10 @@ Public Class Enums
         Coupon = 10000
         ' Names the Common_Objects files use that no member above stands for.
         SDNP = 10001
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        Statements = Statement
+        ACHAccountStatements = 10002
+        Unknown = 10003
     End Enum
 
     ''' <summary>
@@ -2484,6 +3558,9 @@ Public Class Enums
         Newspaper
         StoppedBy
         Other
+    ' Names the 005 (Caliber) files use.
+    RentalMagazine = Magazine
+    StoppedByOfficeOrSawProperty = StoppedBy
     End Enum
 
     ''' <summary>
@@ -2948,6 +4025,115 @@ Public Class Enums
         ucFullCheckRegisterSingleAccount
         vSecurityDeposits
         AccountsReceivableAged
+        ' The log kinds the viewer log options dialog (005 frmViewerLogOptions) tells apart.
+        frmViewerLog
+        frmViewerDueDiligenceReport
+        Phase1ESA
+        ' Names the 005 (Caliber) files use.
+        BatchDefinitions = 446
+        ClientReport = 447
+        ' Report kinds the 005 (Caliber) report toolboxes and viewers run (numbered on from the last).
+        ACHBatchRun = 448
+        ACHDataReport = 449
+        APDistributionReclass = 450
+        ARAgingReport = 451
+        ARAgingReportByPCS = 452
+        ARAgingReportByPCSSingleCC = 453
+        ARAgingReportDetailTAcct = 454
+        ARAgingReportDetailTAcctSingleCC = 455
+        ARAgingReportDetailbyPC = 456
+        ARAgingReportSingleCC = 457
+        ARTransaction = 458
+        AchAndCynoViaScheduledPayment = 459
+        ActiveClientUnitCount = 460
+        AllHomeowners = 461
+        ApBankAccounts = 462
+        ApVendors = 463
+        ArAgingReportDetailReport = 465
+        ArAgingReportDetailReportSingleCC = 466
+        AssessmentIncome = 467
+        BankReconciliations = 468
+        BankReconciliationsAllPages = 469
+        BasicHTML = 470
+        BatchReport = 471
+        BellanexCustomBudgetComparison = 472
+        BoardPacket = 473
+        BudgetPlanning = 474
+        CA_DelinquencyReport = 475
+        CA_InvoiceReport = 476
+        CA_LettersReport = 477
+        CA_MgmtFeeReport = 478
+        CA_VendorReport = 479
+        CDDailyLog = 480
+        CSViolation = 481
+        CaliberWebMailing = 482
+        CaliberWebUsage = 483
+        CaliberWebUserName = 484
+        CashApplication = 485
+        CashBalances = 486
+        CashReceived = 488
+        CheckRegisterSingleAccount = 489
+        ClientClosing = 490
+        ClientLockbox = 491
+        ContactReport = 492
+        CorporateAccountARAging = 493
+        EmailDropReport = 494
+        EmergencyContact = 495
+        FieldCodeList = 496
+        GLReportRefined = 497
+        GLReportRefinedByCC = 498
+        GallavikPritevoCustomMonthlyRentRoll = 499
+        GenerateDisbursements = 500
+        HomeApprovedBudgets = 501
+        HomeBankInfo = 502
+        HomeLevelAccountActivity = 503
+        HomeLevelAccountBalance = 504
+        HomeownerActivityTAcct = 505
+        HomeownerActivityTAcctBasicCC = 506
+        HomeownerActivityTAcctDetail = 507
+        HomeownerActivityTAcctDetailCC = 508
+        HomeownerResale = 509
+        IncomeStatementSingleCC = 510
+        InsuranceReport = 511
+        IxrivoCustomBalanceSheetReport = 512
+        KeysCustomReport = 513
+        KnowledgeBase = 514
+        MaintenanceCompanyInvoices = 515
+        MelretroCustomBalanceSheetReport = 516
+        OISummary = 517
+        OpenChargesByPC = 518
+        PELRAVELBudgetDetail = 519
+        PELRAVELBudgetDetailByCC = 520
+        PELRAVELBudgetProjection = 521
+        PELRAVELBudgetProjectionByCC = 522
+        PELRAVELBudgetSummary = 523
+        PELRAVELCashFlow = 524
+        PELRAVELCashFlowByCC = 525
+        PrepaidAndAR = 527
+        PritevoCustomMonthlyRentRoll = 528
+        ReconReport = 529
+        RentRollCC = 530
+        RepairLog = 531
+        SecurityDeposit = 532
+        SendLetterReport = 533
+        UserCustom = 534
+        UserDisplay = 535
+        VacantClosings = 536
+        Vendor1099AllDetailsHome = 537
+        rptEmployeeUsage = 538
+        ' The email failure (bounce) report of the email forms (042 Classes.Reports).
+        EmailFailureReport = 539
+        ' The custom report wrappers and reports of 050 (Caliber.CustomReports).
+        KeysResidentStaffRequests = 540
+        WAYearOverYear = 541
+        FOOCustomBalanceSheet = 542
+        BudgetComparisonByCostCenters = 543
+        BudgetReport = 544
+        CustomPELRAVELBudgetProjection = 545
+        BudgetSummary = 546
+        CashFlow2021 = 547
+        CustomReport = 548
+        Budget_Projection_CC = 549
     End Enum
 
     Public Enum ReportsToolboxTypes
@@ -2955,6 +4141,15 @@ Public Class Enums
         Home = 1
         Group = 2
         CorporateAccounting = 3
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        _ChartsHome = Home
+        DashboardReports = 4
+        RentalOps = 5
+    ' Names the 005 (Caliber) files use.
+    ClientLevel = Client
+    CorpAccountingLevel = CorporateAccounting
+    HomeLevel = Home
+    ManagementCompanyLevel = 6
     End Enum
 
     Public Enum RequestedBy
@@ -3035,6 +4230,15 @@ Public Class Enums
         DailyAt
         WeeklyAt
         MonthlyAt
+        ' The plural names the main window's schedule list (005 frmMain) uses.
+        Minutes = Minute
+        Hours = Hour
+        Days = Day
+        Weeks = Week
+        Months = Month
+        Daily = DailyAt
+        WeeklyDayX = WeeklyAt
+        MonthsDayX = MonthlyAt
     End Enum
 
     Public Enum ScheduleItemOutputTypes
@@ -3044,6 +4248,8 @@ Public Class Enums
         SmartStreetAutoUpload = 3
         TALBEROAutomated = 4
         UploadViaAPI = 5
+    ' Names the 005 (Caliber) files use.
+    FTPS = FTPoverSSL
     End Enum
 
     ''' <summary>
@@ -3166,6 +4372,66 @@ Public Class Enums
         qbFTPPort
         qbFTPUsername
         qbUseSFTP
+        ' The parameters the task agent jobs of the main window (005 frmMain) read.
+        ClientID
+        ClientNumber
+        RunDate
+        AlliancePass
+        SkipAMLM
+        SkipArb
+        SkipFunding_BCFD
+        SkipFunding_DFD
+        SkipFunding_IFD
+        SkipMajors
+        EMPLOYEE
+        LB
+        METAINFO
+        USECHECKDATE
+        USECOUNTS
+        BATCHDATESTOP
+        PAYMENT_TYPE_AMOUNTS
+        RECON_NUMBER
+        ATICA_FILENAME
+        VERSANET_FILENAME
+        LOCKBOXOUTPUTTYPES
+        POSTDIR
+        UPDATEAUDIT
+        TEMPLATE
+        SELECTEDGROUPS
+        ESCROWREFID
+        EXPFOLDER
+        INCLUDEPOSTAGE
+        INCLUDECHECKDIGIT
+        ACTIVATEWORKFLOW
+        BOOLEAN_YESNO
+        CHART_TEMPLATE
+        CUSTOMER_SCHEMA
+        CUSTOMER_SCHEMA_TEXT
+        EMAILTO
+        EMAIL_ERROR_ADDRESS
+        EMAIL_REFID
+        FILE_LOCATION
+        FIVEBANDREPORT
+        IMPORT_LOCATION
+        LOCATE_LETTER_ARCHIVE
+        OUTPUT_BATCH_FILE_PATH
+        OUTPUT_PATH
+        PATH
+        SKIPCONFIRMATIONSCREEN
+        SUITENO
+        TASKAGENTEXECUTE
+        TEMPNAME
+        UPDATECONVERSIONRATES
+        UPEACHF
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        UsePriorAccountNumbers = AutoBankInt_Lockbox_UsePriorAccountNumbers
+        HasCheckedPostingDate = 161
+        PostingDescription = 162
+        SpecifyPostingDate = 163
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        BankLink_ELMENIA = 164
+        BankLink_ELMENIA_signon_password = 165
+        BankLink_ELMENIA_signon_user = 166
     End Enum
 
     ''' <summary>
@@ -3204,6 +4470,34 @@ Public Class Enums
         PhoneNumber
         VendorTaxIDNumber
         Block
+    ' Names the 005 (Caliber) files use.
+    AdditionalAcctNumber = 32
+    CFData = 33
+    CaptiveInsurer = 34
+    CheckNumber_AP = 35
+    CheckNumber_AR = 36
+    ClientContacts = 37
+    ClientContactsEmail = 38
+    ClientEmail = 39
+    Client_Master = 40
+    Clients = 41
+    Clients_And_SubClients = 42
+    CodeNumber = 43
+    CorporateCaptive = 44
+    Divisions = 45
+    Divisions_Master = 46
+    Groups_And_CorpCaptives = 47
+    Invoices = 48
+    MailingAddress = 49
+    Maintenance = 50
+    PendingActivations = 51
+    PlateNumber = 52
+    SerialNumber = 53
+    SubClients = 54
+    TaxID_Vendors = 55
+    UnitAddress = 56
+    Vendors_Manage = 57
+    Violations = 58
     End Enum
 
     ''' <summary>
@@ -3224,6 +4518,11 @@ Public Class Enums
         Points = 0
         Rectangle = 1
         Circle = 2
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        Ellipse = Circle
+        Poly = Points
+        Polygon = Points
+        Square = Rectangle
     End Enum
 
     ''' <summary>
@@ -3256,6 +4555,10 @@ Public Class Enums
         ByUnitLotNumber = LotNumber
         ByStartDate = StartDate
         ByMailingAddress = MailingAddress
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        UnitNumber = 6
+    ' Names the 005 (Caliber) files use.
+    OwnerName = OwnerLastName
     End Enum
 
     Public Enum StatementFrequencies
@@ -3263,6 +4566,9 @@ Public Class Enums
         Quarterly
         SemiAnnual
         Annual
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        Annually = Annual
+        Semi_Annually = SemiAnnual
     End Enum
 
     ''' <summary>
@@ -3292,16 +4598,42 @@ Public Class Enums
         GenerateDataVaultAutomatedValidations
         DataVaultAccountRequestUpdate
         RequestChargebacks
+    ' Names the 005 (Caliber) files use.
+    ACHItemsEmail = 19
+    APPtoDDA = 20
+    AutoRec = 21
+    AutomatedCDAP = 22
+    BankStatementImport = 23
+    CaliberAuto = 24
+    CaliberAutoExce = 25
+    CouponQueue_Email = 26
+    FileProcessingPAYPurgeE = 27
+    FileProcessingPurgeE = 28
+    FileProcessingSysPurgeE = 29
+    LockboxEmail = 30
+    PositivePayDownload = 31
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        AccountReconciliation = 32
     End Enum
 
     Public Enum TaxFormOutputTypes
         Form1099 = 0
         Form1096 = 1
+        ' The 1099 output choices of the main window (005 frmMain).
+        None = -1
+        Standard = 2
+        OneClientOnePeriod = 3
     End Enum
 
     Public Enum TemplateRecipientTypes
         Contact
         Vendor
+    ' Names the 005 (Caliber) files use.
+    BestEx = 2
+    Investor = 3
+    Loan = 4
+    Standard_Email = 5
+    User = 6
     End Enum
 
     Public Enum TemplateUsageTypes
@@ -3317,6 +4649,23 @@ Public Class Enums
         Move
         ' The report group form (089) loads the templates of every usage.
         All = -1
+    ' Names the 005 (Caliber) files use.
+    ArchitecturalLetter = 9
+    DelinquencyLetter = 10
+    Email = 11
+    EscrowDocument = 12
+    MaintenanceCompanyInvoice = 13
+    MiscellaneousLetter = 14
+    StandardLetters = 15
+    ViolationLetter = 16
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        EmailAndLetter = 17
+        ' The letters after a deposit (005 frmNFSWizard).
+        Letter_PostDeposit = 18
+        ' Names the 005 (Caliber) files use.
+        [Case] = 19
+        ViolationClose = 20
+        WorkOrderCreate = 21
     End Enum
 
     Public Enum Ten99Types
@@ -3332,6 +4681,11 @@ Public Class Enums
         None = -1
         ' The 1099 detail report (089) reads the medical and legal threshold.
         MedicalLegal = 4
+        ' Names the 005 (Caliber) files use.
+        Attorney = GrossProceeds
+        Other = OtherIncome
+        Type1099MISC = MISC
+        Type1099NEC = NEC
     End Enum
 
     Public Enum ToggleStates
@@ -3341,6 +4695,31 @@ Public Class Enums
         Open
         PastDue
         All
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        AllViolations = 6
+        CheckViolations = 7
+        Commitments = 8
+        ComplianceViolations = 9
+        FixViolations = 10
+        ShowAllUnits = 11
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        Aggregate = 12
+        Closed = 13
+        Compliance = 14
+        Delinquent = 15
+        Expired = 16
+        Expiring = 17
+        Hidden = 18
+        Off = 19
+        Pending = 20
+        Scheduled = 21
+        Unpaid = 22
+        ' Names the 005 (Caliber) files use.
+        NoColor = 23
+        OrangeOnly = 24
+        PurpleOnly = 25
+        RedOnly = 26
+        YellowOnly = 27
     End Enum
 
 
@@ -3380,6 +4759,31 @@ Public Class Enums
         ACH = 14
         Lockbox = 15
         Rental = 16
+        ' Names the 005 (Caliber) files use.
+        Architectural = 17
+        Billing = 18
+        BillingRecordLocal = 19
+        File = 20
+        Import = 21
+        Interest = 22
+        Manual = ManualEntry
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        iColligo = iColligoImport
+        Automatic = 23
+        BulkModule = 24
+        JournalEntries = 25
+        Standard = 26
+    ' Names the 005 (Caliber) files use.
+    Payable = 27
+    SentToiColligo = 28
+    System = 29
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        Caliber = 30
+        ' More sources the 005 forms (g4's) name.
+        NewArEntryForm = ManualEntry
+        None = -1
+        ' Names the 005 (Caliber) files use.
+        Other = 31
     End Enum
 
 
@@ -3421,6 +4825,10 @@ Public Class Enums
         Normal = Employee
         ' Names the invoice entry part (024) uses: those that name a member above are joined to it.
         User = Employee
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        Client = ClientContact
+        ' The program's own users (005 forms).
+        CaliberUser = Employee
     End Enum
 
     Public Enum ViolationActionReferenceTypes
@@ -3429,6 +4837,9 @@ Public Class Enums
         Hearing
         ' Names the Common_Objects files use that no member above stands for.
         Document
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        FineAmount = Fine
+        PROS_CLIENT = 4
     End Enum
 
     ''' <summary>
@@ -3455,6 +4866,31 @@ Public Class Enums
         LetterHeldForDelinquency
         ' Names the Common_Objects files use that no member above stands for.
         Status_All_Vehicles_Immobilize
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        Assessed = Fined
+        DelinquencyHoldEncountered = LetterHeldForDelinquency
+        LETTER_NOT_SENT_DELINQUENCY_HOLD = LetterHeldForDelinquency
+        LETTER_READY_TO_PRINT = ReadyToSendLetter
+        ReadyToPrintLetter = ReadyToSendLetter
+        RedyToSendLetter = ReadyToSendLetter
+        LetterReSent = ReprintedLetter
+        LetterSent = PrintedLetter
+        SentLetter = PrintedLetter
+        SendLetter = PrintedLetter
+        NextFollowUpDateChanged = ChangedDeadline
+        StatusChanged = ChangedStatus
+        ViolationStarted = Created
+        FineAssessedManually = 12
+        FollowUp = 13
+        INVC_SENT = 14
+        LeinFee = 15
+        ManualChange = 16
+        StageEntered = 17
+        TakeFineAction = 18
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        LetterGenerated = 19
+        ' Names the 005 (Caliber) files use.
+        Closed = 20
     End Enum
 
     ''' <summary>
@@ -3478,6 +4914,10 @@ Public Class Enums
         Open = 0
         Closed = 1
         Monitored = 2
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        Cancelled = 3
+        ' Names the 005 (Caliber) files use.
+        PastDue = 4
     End Enum
 
 
@@ -3611,6 +5051,26 @@ Public Class Enums
         Paid_Cleared = InvoicePaidCleared
         Rejected_Cleared = InvoiceRejectedCleared
         Detail_Line_Item_Removed = InvoiceLineItemRemoved
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        Prepared = 57
+        Updated = 58
+    ' Names the 005 (Caliber) files use.
+    APApproval = 59
+    AutomaticPost = 60
+    BdApproved = 61
+    BoardApproval = 62
+    CreateInvoice = 63
+    ManagerApproval = 64
+    Posted = 65
+    Processed = 66
+    Ready2Pay = 67
+        ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
+        ManagerApproved = ManagerApprovedFlagWasSet
+        PostedToGL = PostedToGLFlagWasSet
+        ' The override actions the 005 invoice forms (g4's) log.
+        APOverride = 68
+        BoardOverride = 69
+        ManagerOverride = 70
     End Enum
 
     Public Enum WorkFlowItemTypes
@@ -3620,6 +5080,8 @@ Public Class Enums
         ApprovalItem = Invoice
         ' Names the invoice entry part (024) uses: those that name a member above are joined to it.
         AP_Invoice = Invoice
+        ' The plural name the 005 forms use.
+        Invoices = Invoice
     End Enum
 
     ''' <summary>
@@ -3636,6 +5098,16 @@ Public Class Enums
         Manual
         ' Names the Common_Objects files use that no member above stands for.
         Modulus11
+        ' The names the account number settings (005 frmManagementCompanySettings) use.
+        ClientPrefix = AutoWithClientCodePrefix
+        ClientPrefixSetting = AutoWithClientCodePrefix
+        GroupPrefix = AutoWithGroupCodePrefix
+        GroupPrefixSetting = AutoWithGroupCodePrefix
+        NoPrefixSetting = AutoWithNoPrefix
+        NoSetting = [Global]
+        None = Manual
+        ' Names the 005 (Caliber) files use.
+        EnableNominalLength = 6
     End Enum
 
 #Region " Delinquency constants "
@@ -3670,6 +5142,23 @@ Public Class Enums
     ''' <summary>Cost center ids that stand for a rule, not a cost center: ClientCC_UseGroup takes the group's.</summary>
     Public Enum CostCenterSpecialValues
         ClientCC_UseGroup = -2
+    End Enum
+
+    ' The areas the 005 (Caliber) files time their methods under (LoggingService.PerfTimer).
+    Public Enum ModuleTitles
+        Architectural = 0
+    End Enum
+
+    Public Enum ModuleNames
+        ArchitecturalRequest = 0
+    End Enum
+
+    ' The billing records list (005 frmBillingRecords) names the calculation types so.
+    Public Enum CalculationType
+        Fixed = BillingRecordCalcTypes.Fixed
+        EvenDistribution = BillingRecordCalcTypes.EvenDist
+        SquareFeet = BillingRecordCalcTypes.SQFT
+        Percentage = BillingRecordCalcTypes.PercentBilling
     End Enum
 
 End Class

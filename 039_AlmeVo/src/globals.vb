@@ -5,4 +5,6 @@ Public Module Globals
     ''' module first loads.
     ''' </summary>
     Public gUserSettingsPath As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\" & "Caliber" & "\"
+    ''' <summary>The text of the first entry of a filter list, ID 0, that stands for every item (as the delinquency filter's "&lt;All&gt;").</summary>
+    Public Const ComboAll As String = "<All>"
 End Module

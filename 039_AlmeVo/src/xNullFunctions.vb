@@ -1,5 +1,10 @@
 Public Module xNullFunctions
     ''' <summary>
+    ''' The dir that reads a database value into a default: "" for sNull (the field code chooser's
+    ''' name for dir 0).
+    ''' </summary>
+    Public Const ZeroLengthString As Integer = 0
+    ''' <summary>
     ''' dir = 0 reads a database value into a default ("" for Nothing, DBNull or a failed
     ''' conversion). Any other dir returns SQL literal text.
     ''' </summary>
@@ -203,6 +208,11 @@ Public Module xNullFunctions
                 Return 0
             End If
         End If
+    End Function
+
+    ''' <summary>The date dNull gives for a missing value (1 January 2000): the "no date" callers compare against.</summary>
+    Public Function dNull() As Date
+        Return #1/1/2000#
     End Function
 
     <System.Diagnostics.DebuggerStepThrough()> _

@@ -14,6 +14,20 @@ Public Class Integration
     Public Enum QUAVENOCheckTypes
         AP
         AR
+    ' Names the 005 (Caliber) files use.
+    Lockbox = 2
+        ' Names the 005 (Caliber) files use.
+        Original = 3
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        ARCheck = AR
+        Check = 4
+        QUAVENOCheckTypeImage = 5
+        ' The names the 005 payment forms use.
+        APCheck = AP
+        AccountsPayable = AP
+        OriginalCheckFront = Original
+        ' Names the program (005) uses.
+        ARChecks = AR
     End Enum
 
     Private mAPIConfig As ApiTaskConfig = New ApiTaskConfig

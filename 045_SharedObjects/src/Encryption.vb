@@ -131,4 +131,17 @@ Namespace Encryption
         End Function
     End Class
 
+    ''' <summary>
+    ''' Public-key encryption for a payload sent to a service (005 frmMain's task agent requests).
+    ''' The key is the RSA public key in .NET's XML form.
+    ''' </summary>
+    Public Class AsymmetricRSA
+        Public Shared Function RSAEncrypt(data As Byte(), publicKeyXml As String) As Byte()
+            Using rsa As New RSACryptoServiceProvider()
+                rsa.FromXmlString(publicKeyXml)
+                Return rsa.Encrypt(data, True)
+            End Using
+        End Function
+    End Class
+
 End Namespace

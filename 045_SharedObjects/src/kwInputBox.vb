@@ -33,4 +33,11 @@ Public Class kwInputBox
         Text = title
         txtValue.Text = defaultValue
     End Sub
+
+    ''' <summary>The text typed in the box.</summary>
+    Public ReadOnly Property Value As String
+        Get
+            Return txtValue.Text
+        End Get
+    End Property
 End Class

@@ -6,6 +6,13 @@ Public Class frmReason
         PaymentReprint
         PaymentVoid
         InvoiceVoid
+        ' Names the 005 (Caliber) files use.
+        VoidInvoice = InvoiceVoid
+        EnterDateAndReason = 3
+        ' The names the 005 payment viewer and main window (g4's) open it with.
+        ReprintComments = PaymentReprint
+        VoidComments = PaymentVoid
+        Void_New_Entry = InvoiceVoid
     End Enum
 
     Public ReadOnly Property SelectedDate As Date

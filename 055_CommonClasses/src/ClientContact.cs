@@ -78,6 +78,21 @@ namespace CommonClasses
             Other = 3
         }
 
+        /// <summary>RefType read as a kind of contact: owners and occupants are people with a chosen
+        /// name (NameOption); vendors and others are companies.</summary>
+        public enum RefTypeEnum
+        {
+            Person = ClientContactTypes.Owner,
+            User = ClientContactTypes.Occupant
+        }
+
+        /// <summary>NameOption of a person: the index of the chosen name, the first (0) or the second
+        /// (1) person; an option above Individual names more than one.</summary>
+        public enum NameOptionEnum
+        {
+            Individual = 1
+        }
+
         public Phone PrimaryPhone
         {
             get

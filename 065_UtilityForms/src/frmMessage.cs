@@ -12,6 +12,9 @@ namespace UtilityForms
         private readonly MemoEdit txtMessage;
         private readonly SimpleButton btnOK;
 
+        // 024's frmVendorCredits opens it with no text: the text it showed there is held by no file.
+        public frmMessage() : this(string.Empty) { }
+
         public frmMessage(string message)
         {
             Text = "Message";

@@ -61,6 +61,16 @@ Public Class ARAutomation
     End Property
 
     ''' <summary>
+    ''' The form the admin dashboard calls with named arguments (one record posted at a time): imghdrid
+    ''' receives the count of posted items, nPostingID the new report ID, documentID is the lockbox file.
+    ''' Payment applications are not run (as in the bank imports); bTestMode and nRejectsLevel are not
+    ''' used by the import. documentID is a Long so that positional callers keep the overload below.
+    ''' </summary>
+    Public Function RunLockboxImportProc(ByVal LBFileName As String, ByVal recs As DataTable, ByRef imghdrid As Integer, ByVal description As String, ByVal pConnectionString As String, ByVal pUrl As String, ByVal pConnectionType As AlmeVo.Enums.ConnectionTypes, ByVal bTestMode As Boolean, ByVal nRejectsLevel As Integer, ByVal nLockboxSource As AlmeVo.Enums.LockboxSources, ByRef nPostingID As Integer, ByVal documentID As Long, ByRef sError As String) As Boolean
+        Return RunLockboxImportProc(LBFileName, recs, imghdrid, description, pConnectionString, pUrl, pConnectionType, False, CInt(documentID), nLockboxSource, nPostingID, 0, sError)
+    End Function
+
+    ''' <summary>
     ''' Imports one lockbox file. It validates the rows, splits them into payment lines, and posts
     ''' one group per client, posting code, date, transaction account and cost center. It then runs
     ''' delinquency cleanup, the report and, for JHA, an alert. Returns False with erMsg set on

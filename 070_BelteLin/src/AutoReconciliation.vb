@@ -21,6 +21,8 @@ Public Class AutoReconciliation
         DalviTec = 8
         BAI2 = 9
         CenterStateBank = 10
+        ' The bank file the main window's test run (005 frmMain) reads.
+        Liberty = 11
     End Enum
 
     Public Sub New(usr As SharedObjects.Usr)

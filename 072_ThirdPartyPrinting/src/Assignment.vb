@@ -84,6 +84,11 @@ Public Class Assignment
 End Class
 
 Public Class Functions
+    ''' <summary>The providers' MD5 hash of a password (32 lowercase hex characters), for the program's callers.</summary>
+    Public Function GetMD5HashData(ByVal data As String) As String
+        Return Globals.GetMD5HashData(data)
+    End Function
+
     ''' <summary>The saved assignment for a job type, with its provider and options loaded; Nothing when none is set.</summary>
     Public Function GetAssignmentFromJobType(ByVal jobType As Assignment.PrintJobTypes) As Assignment
         Dim ds As New DataSet

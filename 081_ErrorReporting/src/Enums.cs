@@ -73,7 +73,14 @@ namespace ErrorReporting
             Mark_Successful = MarkAllSuccessful,
             Attach_Document = AttachDocumentsToRecipientRecords,
             MergeErrors = MergeDocuments,
-            merge_error = MergeDocuments
+            merge_error = MergeDocuments,
+            // Names the 005 (Caliber) files use.
+            CouldNotCombineAccountStatement = 49,
+            ThirdPartyFailedOnPrintJobSubmission = 50,
+            ThirdPartyPrintingIssue = 51,
+            UnableToCreateRecipient = 52,
+            // The returned item letter of the returned-item wizard (005 frmNFSWizard).
+            ReturnedItemLetter = 53,
         }
     }
 }

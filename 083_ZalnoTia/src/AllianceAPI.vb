@@ -16,6 +16,9 @@ Public Class AllianceAPI
     Private mUserName As String
     Private mPassword As String
 
+    ''' <summary>Raised once a lockbox document is fetched (before it is shown) or not found, so a caller's wait display can close.</summary>
+    Public Event CancelWaitThread()
+
     Public Property BaseUrl As String = If(Environment.GetEnvironmentVariable("CALIBER_ALLIANCE_API_URL"), "http://localhost/alliance/")
 
     Public Sub New(ByVal mgmtCoId As String, ByVal authKey As String, ByVal userID As Integer)
@@ -88,6 +91,88 @@ Public Class AllianceAPI
             errMsg = ex.Message
             Return False
         End Try
+    End Function
+
+    ''' <summary>
+    ''' Fetches both sides of one lockbox document (a check or a coupon) into front and back; with
+    ''' showImage set they are shown in frmCheck under title. False, with the reason in errMsg, when the
+    ''' bank has no image or the call fails. CancelWaitThread is raised in every case.
+    ''' </summary>
+    Public Function GetLockboxDocument(ByVal documentID As Long, ByVal managementCompanyID As String, ByVal associationID As String, ByVal memberID As String,
+                                       ByRef front As Bitmap, ByRef back As Bitmap, ByRef errMsg As String, ByVal showImage As Boolean, ByVal title As String) As Boolean
+        Try
+            Dim request As New LockboxDocumentRequest With {.DocumentID = documentID, .ManagementCompanyID = managementCompanyID,
+                .AssociationID = associationID, .MemberID = memberID}
+            Dim response As LockboxDocumentResponse = Post(Of LockboxDocumentResponse)("LockboxDocument", request)
+            If response Is Nothing OrElse Not response.IsSuccessful Then
+                errMsg = If(response Is Nothing, "", response.StatusMessage)
+                RaiseEvent CancelWaitThread()
+                Return False
+            End If
+            front = ToBitmap(response.FrontImage)
+            back = ToBitmap(response.BackImage)
+            RaiseEvent CancelWaitThread()
+            If showImage AndAlso front IsNot Nothing Then
+                Using f As New frmCheck(front, back, True, 0D, title)
+                    f.ShowDialog()
+                End Using
+            End If
+            Return True
+        Catch ex As Exception
+            errMsg = ex.Message
+            RaiseEvent CancelWaitThread()
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>The management company's authorization key this client signs its requests with.</summary>
+    Public ReadOnly Property ManagementCompanyAuthKey As String
+        Get
+            Return mAuthKey
+        End Get
+    End Property
+
+    ''' <summary>The account's balance as of the date (0 when the bank reports none); a refusal throws a ResponseException.</summary>
+    Public Function GetAccountBalance(ByVal accountNumber As Long, ByVal asOfDate As Date) As Decimal
+        Dim request As New AccountBalanceAsOfDateRequest With {.ManagementCompanyId = mMgmtCoId, .FromDate = asOfDate, .ToDate = asOfDate}
+        request.AccountNumbers.Add(accountNumber)
+        Dim response As AccountBalanceResponse = Post(Of AccountBalanceResponse)("AccountBalanceAsOfDate", request)
+        If response IsNot Nothing AndAlso Not response.IsSuccessful AndAlso Not String.IsNullOrEmpty(response.StatusMessage) Then Throw New ResponseException(0, response.StatusMessage)
+        Return If(response Is Nothing, 0D, response.CurrentBalance)
+    End Function
+
+    ''' <summary>
+    ''' Loads the dates of the account's statements into dates. False, with the bank's reason in
+    ''' responseDescription, when the bank refuses or the call fails.
+    ''' </summary>
+    Public Function GetStatementDates(ByVal accountType As AccountTypes, ByVal accountNumber As String, ByRef dates As List(Of String), ByRef responseDescription As String) As Boolean
+        Try
+            Dim request As New StatementDatesRequest With {.AccountType = accountType, .AccountNumber = accountNumber}
+            Dim response As StatementDatesResponse = Post(Of StatementDatesResponse)("StatementDates", request)
+            If response Is Nothing OrElse Not response.IsSuccessful Then
+                responseDescription = If(response Is Nothing, "", response.StatusMessage)
+                Return False
+            End If
+            dates = response.StatementDates
+            Return True
+        Catch ex As Exception
+            responseDescription = ex.Message
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>The kinds of account the bank opens; a refusal throws a ResponseException.</summary>
+    Public Function GetAccountTypes() As AccountTypesResponse
+        Dim response As AccountTypesResponse = Post(Of AccountTypesResponse)("AccountTypes", New AccountTypesRequest())
+        If response IsNot Nothing AndAlso Not response.IsSuccessful AndAlso Not String.IsNullOrEmpty(response.StatusMessage) Then Throw New ResponseException(0, response.StatusMessage)
+        Return If(response, New AccountTypesResponse())
+    End Function
+
+    ''' <summary>Asks the bank to open an account; returns the opened account, and a refusal throws a ResponseException with the bank's errors.</summary>
+    Public Function GetNewAccount(ByVal request As OpenAccountRequest) As AccountRecord
+        Dim response As OpenAccountResponse = Post(Of OpenAccountResponse)("OpenAccount", request)
+        If response IsNot Nothing AndAlso response.Errors IsNot Nothing AndAlso response.Errors.Count > 0 Then Throw New ResponseException(response.Errors)
+        Return response?.Account
     End Function
 
     ''' <summary>Serializes a record (a lockbox line, a chargeback ...) as JSON, the form it is stored in ExtraData.</summary>

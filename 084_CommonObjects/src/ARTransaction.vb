@@ -716,6 +716,11 @@ Imports LoggingService
         End If
     End Sub
 
+    ''' <summary>A transaction read from its row (the second form's cost-center argument is not read).</summary>
+    Public Sub New(ByVal dr As DataRow)
+        Me.New(dr, 0)
+    End Sub
+
     ''' <summary>
     ''' Columns read without a Contains check must exist, or DataRow.Item throws ArgumentException.
     ''' All other columns are optional and keep their defaults.

@@ -377,6 +377,22 @@ Public Class Account
         End Set
     End Property
 
+    ''' <summary>
+    ''' True for a bank account of the management company's own books: a bank-linked account of
+    ''' the corporate accounting client ([LoadCorporateClient]), not of an association.
+    ''' </summary>
+    Public ReadOnly Property IsMCBank As Boolean
+        Get
+            If Not mIsBankLink OrElse mClientID <= 0 Then Return False
+            Dim ldt As Data = If(mLocalDT, Globals.DT)
+            Dim ds As New DataSet
+            Dim eMsg As String = ""
+            If Not ldt.SelectFill("EXEC LoadCorporateClient", "CAClient", ds, eMsg) Then Return False
+            If ds.Tables("CAClient").Rows.Count = 0 Then Return False
+            Return iNull(ds.Tables("CAClient").Rows(0)("ClientID")) = mClientID
+        End Get
+    End Property
+
     Public Overrides Function ToString() As String
         Using logger As New MethodTimeLogger(MethodBase.GetCurrentMethod(), appString:="GL.Chart of Accounts")
             ' The separator appears only when both parts are non-empty. For example, "1000" and

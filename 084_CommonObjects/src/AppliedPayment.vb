@@ -41,6 +41,27 @@ Public Class AppliedPayment
         Unknown = 0
         AutoEntry = 1
         ManualEntry = 2
+    ' Names the 005 (Caliber) files use.
+    ARApplied = 3
+    Refund = 4
+        ' Names the 005 (Caliber) files use.
+        Automatic = AutoEntry
+        Manual = ManualEntry
+        Standard = AutoEntry
+        auto = AutoEntry
+        user = ManualEntry
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        AppliedPayment = ARApplied
+        Blanket = 5
+        Clear = 6
+        Posting = 7
+    ' Names the 005 (Caliber) files use.
+    ChargeReversal = 8
+        ' A partial credit reversal (005 frmMCBTransactionAccount).
+        PartialCreditReversal = 9
+        ' Names the program (005) uses (deposit entry's application choices).
+        DoNotApply = 10
+        ApplyToSpecificInvoice = 11
     End Enum
 
     Public Property MyApplicationType As AppliedPaymentApplicationTypes

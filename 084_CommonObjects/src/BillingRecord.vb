@@ -313,6 +313,11 @@ Public Class BillingRecord
         mURL = Globals.DT.URL
     End Sub
 
+    ''' <summary>A record read from its row alone, with no posting-code table (the billing records list).</summary>
+    Public Sub New(ByVal dr As DataRow)
+        Me.New(dr, Nothing)
+    End Sub
+
     Public Sub New(ByVal dr As DataRow, ByVal pcdt As DataTable)
         mConnType = Globals.DT.ConnectionType
         mCNStr = Globals.DT.ConnectionString
@@ -484,11 +489,18 @@ Public Class BillingRecord
         ScheduleableBillableAsset
         Other
         RentalOwner
+        ' Names the 005 (Caliber) files use.
+        RentalSpaceType = 5
+        Retired = 6
     End Enum
 
     Enum RentalBRTypes
         RentalUnits
         RentalGroups
+        ' Names the 005 (Caliber) files use.
+        Default_Type = RentalUnits
+        GroupSelection = RentalGroups
+        Group_Invoicing = 2
     End Enum
 
     Enum RoundingOptions
@@ -496,6 +508,11 @@ Public Class BillingRecord
         RoundToNearestDollar
         RoundUpToWholeDollar
         RoundDownToWholeDollar
+        ' Names the program (005) uses for the same options.
+        AllowDecimalFractions = DoNotRound
+        RoundToNearestWholeDollar = RoundToNearestDollar
+        RoundUpToNearestWholeDollar = RoundUpToWholeDollar
+        RoundDownToNearestWholeDollar = RoundDownToWholeDollar
     End Enum
 
     ''' <summary>

@@ -134,6 +134,13 @@ Public Class CheckSetting
             mIsDefault = value
         End Set
     End Property
+    ''' <summary>Where the check sits on the page, top to bottom (Position holds the value).</summary>
+    Public Enum CheckPosition
+        Top = 0
+        Middle = 1
+        Bottom = 2
+    End Enum
+
     Public Property Position As Integer
         Get
             Return mPosition

@@ -25,6 +25,16 @@ Public Class Client
         [Nothing]
         OfficialAddress
         ManagementCompanyAddress
+        ' Names the 005 (Caliber) files use.
+        BillingAddress = 3
+        PhysicalAddress = 4
+        Different = [Nothing]
+        Unique = [Nothing]
+        UniqueAddress = [Nothing]
+        Official = OfficialAddress
+        Management = ManagementCompanyAddress
+        MCAddress = ManagementCompanyAddress
+        MgmtCOAddress = ManagementCompanyAddress
     End Enum
 
     ''' <summary>
@@ -34,11 +44,19 @@ Public Class Client
     Public Enum LateFeeTypes
         Fixed
         Percentage
+    ' Names the 005 (Caliber) files use.
+    FixedAmount = Fixed
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        FlatRate = Fixed
     End Enum
 
     Public Enum VRComplianceOptions
         Stage
         Days
+        ' Names the 005 (Caliber) files use.
+        StageOverride = Stage
+        OpenInDays = Days
+        Off = 2
     End Enum
 
     Public Enum ReopenViolationFromTypes

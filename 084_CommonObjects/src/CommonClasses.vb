@@ -392,6 +392,12 @@ Public Class NotificationProcess
         Violation
         Delinquency
         Architectural
+        ' Names the 005 (Caliber) files use.
+        GeneralProcess = 3
+        ' The names the notification and knowledge base forms (005) use.
+        Violations = Violation
+        Compliance = Violation
+        Cancellation = 4
     End Enum
     Public Overrides Function ToString() As String
         Return mProcessName

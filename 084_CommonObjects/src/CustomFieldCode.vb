@@ -32,6 +32,8 @@ Public Class CustomFieldCode
         Text = 0
         Image = 1
         Link = 2
+        ' Names the 005 (Caliber) files use.
+        dynamic = 3
     End Enum
 
     Public Enum LinkTypes

@@ -56,6 +56,15 @@ Public Class DelinquencyAction
         mARDelinquencyIDs = arDelinquencyIDs
         mBatchID = iBatchID
     End Sub
+    ''' <summary>
+    ''' The same, outside any print batch (batch ID 0), as the delinquency forms record an action.
+    ''' </summary>
+    Public Sub New(iDelinquencyID As Integer)
+        Me.New(iDelinquencyID, 0)
+    End Sub
+    Public Sub New(arDelinquencyIDs As ArrayList)
+        Me.New(arDelinquencyIDs, 0)
+    End Sub
     Public Sub New(dr As DataRow)
         mDelinquencyActionID = CInt(xNullFunctions.iNull(dr("DelinquencyActionID"), 0, True))
         mDelinquencyID = CInt(xNullFunctions.iNull(dr("DelinquencyID"), 0, True))

@@ -334,6 +334,10 @@ Public Class FactSheetItem
         [Boolean]
         [Integer]
         Time
+        ' Names the program (005) uses.
+        NoFormat = General
+        Percentage = 6
+        YesNo = [Boolean]
     End Enum
 
     Public Sub New()

@@ -17,6 +17,9 @@ Public Class Form1096
         Alignment = 0
         F1099Nec = 1
         F1099Misc = 2
+        ' Names the 005 (Caliber) files use.
+        None = 3
+        NEC = F1099Nec
     End Enum
 
     Public Sub New()

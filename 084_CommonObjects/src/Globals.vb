@@ -541,4 +541,6 @@ Public Function MatchWithCynoViaAccountNumbers(accountNumber As String,
                     (isDefaultTAcctID AndAlso payment.accountNumber.ToLower.Equals(accountNumber.ToLower))
         End Function)
 End Function
+    ''' <summary>Set by the main window after login from the data layer's SecurityService.</summary>
+    Public SecurityService As Object
 End Module

@@ -269,6 +269,8 @@
     Enum OwnerOptions
         MailingAddress = 0
         UnitAddress
+        ' Names the program (005) uses: the owner's home (mailing) address.
+        ListHomeAddress = MailingAddress
     End Enum
 
     Enum CountryOptions
@@ -287,6 +289,11 @@
     Enum ClientContactOptions
         All = 0
         Selected
+    ' Names the 005 (Caliber) files use.
+    AllClientContacts = All
+    SpecificContactTypes = Selected
+        ' Names the program (005) uses.
+        ListGroupContacts = 2
     End Enum
 
     Private mIncludeExpriredContacts As Boolean

@@ -26,6 +26,13 @@ Public Class NonStandardACHSettings
         R1ImmedDestName = 3
         R1ImmedOrigName = 4
         R1RefCode = 5
+        ' Names the 005 (Caliber) files use.
+        R1ImmediateDestinationOverride = R1ImmedDest
+        R1ImmediateOriginOverride = R1ImmedOrig
+        R1ModifierOverride = R1FileModifier
+        R1ImmediateDestinationNameOverride = R1ImmedDestName
+        R1ImmediateOriginNameOverride = R1ImmedOrigName
+        R5CompanyNameAsReference = 6
     End Enum
 
 

@@ -22,7 +22,7 @@ Public Class PicRec
 	Private mPath As String = ""
 	Private mBin() As Byte
 	Private mUploadPicRec As Boolean = False
-	Private mPicture As Picture
+	Private mPicture As kwImageGallery.Picture
 	Private mState As Enums.ObjectStates = Enums.ObjectStates.NoChange
 
 	''' <summary>
@@ -174,14 +174,14 @@ Public Class PicRec
 	''' Never returns Nothing. Reading it creates mPicture, and after that UploadFile encodes
 	''' Picture.Image instead of using Bin or Path.
 	''' </summary>
-	Public Property Picture() As Picture
+	Public Property Picture() As kwImageGallery.Picture
 		Get
 			If mPicture Is Nothing Then
-				mPicture = New Picture()
+				mPicture = New kwImageGallery.Picture()
 			End If
 			Return mPicture
 		End Get
-		Set(ByVal Value As Picture)
+		Set(ByVal Value As kwImageGallery.Picture)
 			mPicture = Value
 		End Set
 	End Property
@@ -540,6 +540,14 @@ Public Class PicRec
 		Picture
 		Recording
 		UnitOrCommonArea
+	    ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+	    Image = Picture
+	    Photo = Picture
+	    Violation = 3
+	    ' The kinds the maintenance problem form (005 frmProblem) files under.
+	    VoiceRecord = Recording
+	    Maintenance = 4
+	    General = 5
 	End Enum
 
 	''' <summary>
@@ -550,6 +558,13 @@ Public Class PicRec
 		MaintenanceProblem
 		Unit
 		CommonArea
+	    ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+	    PicRec_Violation = Violation
+	    ViolationPicture = Violation
+	    Communication = 4
+	    ' The names the maintenance problem form (005 frmProblem) uses.
+	    Problem = MaintenanceProblem
+	    Problems = MaintenanceProblem
 	End Enum
 
 End Class

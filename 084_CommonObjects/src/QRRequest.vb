@@ -47,4 +47,37 @@ Public Class QRRequest
             dtmTtl = value
         End Set
     End Property
+    ' Names the program's (005) statement files read the request by.
+    Public Property Ctid As String
+        Get
+            Return ClientId
+        End Get
+        Set(value As String)
+            ClientId = value
+        End Set
+    End Property
+    Public Property iClientID As String
+        Get
+            Return ClientId
+        End Get
+        Set(value As String)
+            ClientId = value
+        End Set
+    End Property
+    Public Property PayeeId As Integer
+        Get
+            Return MgmtId
+        End Get
+        Set(value As Integer)
+            MgmtId = value
+        End Set
+    End Property
+    Public Property AccountType As String = ""
+    Public Property RequestGuid As String = ""
+    ''' <summary>The request's first account (Nothing when it has none).</summary>
+    Public ReadOnly Property Account As QRAccounts
+        Get
+            Return If(Accounts Is Nothing, Nothing, Accounts.FirstOrDefault())
+        End Get
+    End Property
 End Class

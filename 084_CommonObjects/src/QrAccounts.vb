@@ -59,4 +59,40 @@ Public Class QRAccounts
     End Property
 
 
+    ' Names the program's (005) statement files read the account by.
+    Public Property AccountNumber As String
+        Get
+            Return AccountId
+        End Get
+        Set(value As String)
+            AccountId = value
+        End Set
+    End Property
+    Public Property ClientAccountNumber As String
+        Get
+            Return AccountId
+        End Get
+        Set(value As String)
+            AccountId = value
+        End Set
+    End Property
+    Public Property Account As String
+        Get
+            Return AccountId
+        End Get
+        Set(value As String)
+            AccountId = value
+        End Set
+    End Property
+    Public Property AccNumber As String
+        Get
+            Return AccountId
+        End Get
+        Set(value As String)
+            AccountId = value
+        End Set
+    End Property
+    Public Property TacctID As Integer
+    Public Property UnitAccntId As Integer
+    Public Property Amount As Decimal
 End Class

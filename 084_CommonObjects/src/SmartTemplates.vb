@@ -28,6 +28,18 @@ Public Class LayoutItem
         StubSequenceNum
         CouponNote
         QRCode
+        ' Names the 005 (Caliber) files use.
+        HorizontalOcrLine = OCRLine
+        LateAmountDue = LateAmount
+        LateDueDate = LateDate
+        LockboxAcctNumber = LockboxAccountNumber
+        LockboxAddress = LockboxAddr
+        Note = CouponNote
+        StubAmountPaidLine = StubAmountPaidLn
+        StubSequenceNumber = StubSequenceNum
+        UnitAddress = LotAddress
+        ' The name the layout item form (005) uses.
+        OCR = OCRLine
     End Enum
     Public Enum Justification
         Left

@@ -17,4 +17,21 @@ Partial Public Class Template
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Converts a template still kept as a Word document into the RTF form the template editor uses:
+    ''' its file in the templates folder goes through ConvertNewWordDocumentOrTemplateToRTF, which
+    ''' stores the RTF copy, and the template then counts as RTF. True at once when it already is.
+    ''' </summary>
+    Public Function ConvertExistingWordTemplateToRTF(ByRef eMsg As String) As Boolean
+        If mIsRTF Then Return True
+        Dim wordFile As String = StaticObjects.Classes.UnifiedUserSettingsPath.gUnifiedUserSettingsPath & "Templates\" & FileName
+        If Not IO.File.Exists(wordFile) Then
+            eMsg = "The template file (" & wordFile & ") does not exist."
+            Return False
+        End If
+        If Not ConvertNewWordDocumentOrTemplateToRTF(wordFile, eMsg) Then Return False
+        mIsRTF = True
+        Return True
+    End Function
+
 End Class

@@ -1625,11 +1625,26 @@ Imports StaticObjects.Classes
         Architectural = 4
         MaintenanceCompany = 5
         EscrowDocuments = 6
+    ' Names the 005 (Caliber) files use.
+    EscrowDoc = EscrowDocuments
+    MiscellaneousLetter = Miscellaneous
+        ' Names the 005 (Caliber) files use.
+        All = -1
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        LetterHead = 7
+        ' Names the 005 (Caliber) files use.
+        CustomField = 8
+        ' The names the notification processes form (005 frmMasterNotificationProcesses) uses.
+        Violations_New = Violation
+        Cancellation = 9
     End Enum
 
     Public Enum AssignmentTypes
         All = 0
         Selected = 1
+    ' Names the 005 (Caliber) files use.
+    AssignAll = All
+    Selection = Selected
     End Enum
 
 End Class

@@ -12,6 +12,9 @@ Public Class TemplateFieldCode
     Public Enum ItemOrders
         Oldest
         Newest
+    ' Names the 005 (Caliber) files use.
+    Ascending = Oldest
+    Descending = Newest
     End Enum
 
     Private mParams() As OleDb.OleDbParameter

@@ -270,6 +270,10 @@ Public Class TimeMaterialEntry
     Time = 0
     Materials = 1
     Services = 2
+      ' The names the maintenance problem form (005 frmProblem) uses: labour is time, new and repaired parts are materials.
+      Labor = Time
+      NewPart = Materials
+      RepairedPart = Materials
   End Enum
 
 #End Region

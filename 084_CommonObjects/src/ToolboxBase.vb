@@ -18,6 +18,16 @@ Public Class ToolboxBase
     End Set
   End Property
 
+  ''' <summary>
+  ''' The functional area a toolbox's timings are logged under (005 frmMgmtClientListing):
+  ''' "Toolboxes." and the toolbox's name.
+  ''' </summary>
+  Public Overridable ReadOnly Property ToolboxGroupName As String
+    Get
+      Return "Toolboxes." & Name
+    End Get
+  End Property
+
   Private Sub ToolboxBase_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
 
   End Sub

@@ -882,6 +882,14 @@ Public Class Unit
 	End Sub
 
 	''' <summary>
+	''' The bitmask UpdateColorBitmask refreshes, as a caller (005 frmProblem) names it.
+	''' </summary>
+	Public Enum eColorBits
+		Violations = 0
+		Problems = 1
+	End Enum
+
+	''' <summary>
 	''' Mode 0 updates the violation bitmask; any other mode updates the maintenance bitmask.
 	''' The query's result flag is not checked before the value is stored.
 	''' </summary>

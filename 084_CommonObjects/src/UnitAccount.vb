@@ -15,6 +15,11 @@ Public Class UnitAccount
     Public Enum AccountTypes
         Owner
         Tenant
+    ' Names the 005 (Caliber) files use.
+    noType = 2
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        A_Owner = Owner
+        CurrentOwner = Owner
     End Enum
     Private mID As Integer
     Private mAccountType As AccountTypes

@@ -11,6 +11,31 @@
         Maintenance
         Delinquency
         Architectural
+    ' Names the 005 (Caliber) files use.
+    Violations = Violation
+    Alerts = 4
+    General = 5
+    HAZM = 6
+    Inspections_Commercial = 7
+    Inspections_Manufactured_Housing = 8
+    None = 9
+    ServiceRequests = 10
+        ' Names the 005 (Caliber) files use.
+        Arc = Architectural
+        Archive = 11
+        Borrower = 12
+        Critical = 13
+        Hydra = 14
+        MCB = 15
+        Servicing = 16
+        Viewer = 17
+        ' Names the 005 (Caliber) files use.
+        ArchitecturalRequests = Architectural
+        Delinquencies = Delinquency
+        MaintenanceProblems = Maintenance
+        ' The names the filter form (005 frmMiscFilter) uses.
+        MaintenanceFilter = Maintenance
+        Insurance = 18
     End Enum
 
     Enum DateSortOption
@@ -32,12 +57,24 @@
         LastYear
         Between
         Since
+        ' Names the program's (005) viewers use.
+        AllDates = All
+        None = All
+        dtNoDate = All
+        SinceDate = Since
+        dtDateAfter = Since
+        Range = Between
+        Custom = Between
     End Enum
 
     Enum DateFromOptions
         CreatedDate
         LastStatusDate
         LastActionDate
+        ' Names the 005 (Caliber) files use.
+        Created = CreatedDate
+        Status = LastStatusDate
+        DateClosed = 3 ' the maintenance viewer's
     End Enum
 
 #End Region

@@ -647,6 +647,20 @@ Public Class Violation
         CamMobile
         ' Made by the system itself (the auto fines run, 070).
         [System]
+        ' Names the 005 (Caliber) files use.
+        Architectural = 6
+        Lease = 7
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        CALIBER = Desktop
+        User = Desktop
+        UserCreated = Desktop
+        NotificationModule = [System]
+        Action = 8
+        ' The maintenance problem form (005 frmProblem) source.
+        BM_Pro = 9
+        ' Names the program (005) uses.
+        Standard = Desktop
+        ViolationViewer = Desktop
     End Enum
 
     ''' <summary>

@@ -359,7 +359,11 @@ Public Class ViolationAction
         ' ExtendedProperties.
         If dr.Table.Columns.Contains("PDocID") Then mPDocID = AlmeVo.xNullFunctions.iNull(dr("PDocID"))
         If dr.Table.Columns.Contains("ExtendedProperties") Then mExtendedProperties = AlmeVo.xNullFunctions.sNull(dr("ExtendedProperties"))
+        If dr.Table.Columns.Contains("DocManagerID") Then DocManagerID = AlmeVo.xNullFunctions.iNull(dr("DocManagerID"))
     End Sub
+
+    ''' <summary>The document manager record of the letter this action sent (optional column DocManagerID; 0 for none).</summary>
+    Public Property DocManagerID As Integer
 #End Region
 
 #Region "Load DB Parameters"

@@ -4,6 +4,11 @@ Public Class frmAgingbyPCOptions
     Dim mToDate As Date
     Dim mClientID As Integer
 
+    ''' <summary>Without the cost-center checkbox.</summary>
+    Public Sub New(ByVal iClientID As Integer, ByVal HideDate As Boolean, ByVal currentPCS As ArrayList)
+        Me.New(iClientID, HideDate, currentPCS, False)
+    End Sub
+
     Public Sub New(ByVal iClientID As Integer, ByVal HideDate As Boolean, ByVal currentPCS As ArrayList, ByVal bShowCCCheckbox As Boolean)
         ' This call is required by the Windows Form Designer.
         InitializeComponent()

@@ -23,6 +23,21 @@ Public Class frmGLReportOptions
     ''' Most flags only show or hide a control or set its first value. The order below matters
     ''' because LoadForm reads mbBanksOnly and the inactive-accounts checkbox.
     ''' </summary>
+    ''' <summary>For callers that name only the first options: no source list, sources, page-break or zero-balance choice, and no GL-account checkboxes.</summary>
+    Public Sub New(ByVal iClientID As Integer, ByVal bLoadCostCenters As Boolean, ByVal showVoidCb As Boolean, ByVal arAccounts As ArrayList, ByVal bZeroBalances As Boolean, ByVal arCCIDS As ArrayList, ByVal bPageBreakbyCostCenter As Boolean, ByVal bRemoveVoids As Boolean, ByVal bHideDates As Boolean, ByVal bBanksOnly As Boolean)
+        Me.New(iClientID, bLoadCostCenters, showVoidCb, arAccounts, bZeroBalances, arCCIDS, bPageBreakbyCostCenter, bRemoveVoids, bHideDates, bBanksOnly, Nothing, False, False, False, False, False, False)
+    End Sub
+
+    ''' <summary>For callers that stop before the all-accounts and GL-ID checkboxes, which are then not shown.</summary>
+    Public Sub New(ByVal iClientID As Integer, ByVal bLoadCostCenters As Boolean, ByVal showVoidCb As Boolean, ByVal arAccounts As ArrayList, ByVal bZeroBalances As Boolean, ByVal arCCIDS As ArrayList, ByVal bPageBreakbyCostCenter As Boolean, ByVal bRemoveVoids As Boolean, ByVal bHideDates As Boolean, ByVal bBanksOnly As Boolean, ByVal arSources As ArrayList, ByVal bShowSources As Boolean, ByVal showPageBreakOption As Boolean, ByVal showIncludeZero As Boolean, ByVal bAllGLAccountsChecked As Boolean)
+        Me.New(iClientID, bLoadCostCenters, showVoidCb, arAccounts, bZeroBalances, arCCIDS, bPageBreakbyCostCenter, bRemoveVoids, bHideDates, bBanksOnly, arSources, bShowSources, showPageBreakOption, showIncludeZero, bAllGLAccountsChecked, False, False)
+    End Sub
+
+    ''' <summary>For callers that stop before the GL-ID checkbox, which is then not shown.</summary>
+    Public Sub New(ByVal iClientID As Integer, ByVal bLoadCostCenters As Boolean, ByVal showVoidCb As Boolean, ByVal arAccounts As ArrayList, ByVal bZeroBalances As Boolean, ByVal arCCIDS As ArrayList, ByVal bPageBreakbyCostCenter As Boolean, ByVal bRemoveVoids As Boolean, ByVal bHideDates As Boolean, ByVal bBanksOnly As Boolean, ByVal arSources As ArrayList, ByVal bShowSources As Boolean, ByVal showPageBreakOption As Boolean, ByVal showIncludeZero As Boolean, ByVal bAllGLAccountsChecked As Boolean, ByVal bShowAllGLCheckbox As Boolean)
+        Me.New(iClientID, bLoadCostCenters, showVoidCb, arAccounts, bZeroBalances, arCCIDS, bPageBreakbyCostCenter, bRemoveVoids, bHideDates, bBanksOnly, arSources, bShowSources, showPageBreakOption, showIncludeZero, bAllGLAccountsChecked, bShowAllGLCheckbox, False)
+    End Sub
+
     Public Sub New(ByVal iClientID As Integer, ByVal bLoadCostCenters As Boolean, ByVal showVoidCb As Boolean, ByVal arAccounts As ArrayList, ByVal bZeroBalances As Boolean, ByVal arCCIDS As ArrayList, ByVal bPageBreakbyCostCenter As Boolean, ByVal bRemoveVoids As Boolean, ByVal bHideDates As Boolean, ByVal bBanksOnly As Boolean, ByVal arSources As ArrayList, ByVal bShowSources As Boolean, ByVal showPageBreakOption As Boolean, ByVal showIncludeZero As Boolean, ByVal bAllGLAccountsChecked As Boolean, ByVal bShowAllGLCheckbox As Boolean, ByVal bShowGLIDsCheckbox As Boolean, Optional ByVal bCheckShowInactiveGlAccounts As Boolean = False)
 
         Dim I As Integer

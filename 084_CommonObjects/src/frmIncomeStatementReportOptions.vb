@@ -3,6 +3,11 @@ Imports AlmeVo
 Imports AlmeVo.Globals
 Imports SharedObjects.Globals
 Public Class frmIncomeStatementReportOptions
+    ''' <summary>With the dates shown and no cost-center list passed.</summary>
+    Public Sub New(iClientID As Integer)
+        Me.New(iClientID, False, Nothing)
+    End Sub
+
     Sub New(iClientID As Integer, bHideDates As Boolean, arCCIDS As ArrayList)
 
         ' This call is required by the designer.

@@ -11,6 +11,11 @@ Public Class frmResStatementOptions
     Private mDS As DataSet = New DataSet
     Private mCostCenterID As Integer = 0
 
+    ''' <summary>With the dates shown, no account list passed and no cost center.</summary>
+    Public Sub New(iClientID As Integer)
+        Me.New(iClientID, False, Nothing, False, 0)
+    End Sub
+
     Sub New(iClientID As Integer, ByVal bHideDates As Boolean, arAccounts As ArrayList, ShowCostCenter As Boolean, iCostCenterID As Integer)
 
         'Initialize form components

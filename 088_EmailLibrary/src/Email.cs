@@ -25,11 +25,37 @@ namespace EmailLibrary
         public enum EmailProviders
         {
             SendGrid,
-            AmazonSES
+            AmazonSES,
 
+            // Names the 005 (Caliber) files use.
+            Default = SendGrid,
+            SmtpClient = 2,
+            _ingEmail = 3,
+            // Names the 005 (Caliber) files use.
+            None = 4,
+            Caliber = 5,
+            // A sender whose provider was never chosen (005 frmMain).
+            Provider_NotSet = 6,
+            NotSet = Provider_NotSet,
+            // Names the program (005) uses: the same as a member above, or one no member above stands for.
+            Unknown = Provider_NotSet,
+            // The name the AP invoice entry form (077) gives it.
+            Undecided = Provider_NotSet,
+            // The provider the tree's email alert (005) sends through.
+            Mailgun = 7,
         }
         EmailProviders emailProvider;
         private CaliberData.ConnectionParameters cp;
+
+        /// <summary>
+        /// The kind of object an email is sent for (the mail form's target); the values are those of
+        /// AlmeVo.Enums.ObjectTypes.
+        /// </summary>
+        public enum CaliberObjectTypes
+        {
+            Client = 1,
+            Group = 2,
+        }
 
         public enum EmailSettingTypes
         {
@@ -42,7 +68,38 @@ namespace EmailLibrary
             Escrow_Document,
             Email_Alert,
             Miscellaneous_Letter,
-            Returned_Item_Notice
+            Returned_Item_Notice,
+            // Names the 005 (Caliber) files use.
+            DelinquencyNotice = Delinquency,
+            GlobalArc = Architectural,
+            _ingEmail = 10,
+            // Names the 005 (Caliber) files use.
+            FormLetterWAttachment = 11,
+            FourthAccount = 12,
+            MiscellaneousLetters = Miscellaneous_Letter,
+            etAuto = 13,
+            // The kinds of sender the main window (005 frmMain) sets up and converts the old settings to; each name is also the sender address prefix.
+            DelinquencyClient = 14,
+            DelinquencyHOA = 15,
+            DelinquencyHomeowner = 16,
+            DelinquencyInternal = 17,
+            UserPasswordReset = 18,
+            NewBilling = 19,
+            Support = 20,
+            InvoiceApprovalRequest = 21,
+            Welcome = 22,
+            Company = 23,
+            User = 24,
+            EmailType_Manager = 25,
+            // Names the program (005) uses: the same as a member above, or one no member above stands for.
+            IMAP = 26,
+            NotSet = 27,
+            // The contact list (005 frmContacts) opens the mail form on the general email settings.
+            EmailSettings = 28,
+            // Names the program's (005) delinquency, tree and delivery option forms use.
+            DelinquencyLetters = Delinquency,
+            EmailAlert = Email_Alert,
+            EscrowDocuments = Escrow_Document,
         }
 
         private int customerId;

@@ -23,6 +23,8 @@ Partial Public Class BudgetComparisonReport
         Amount
         Percent
         Both
+    ' Names the 005 (Caliber) files use.
+    ActualVsBudget = 3
     End Enum
 
 #End Region

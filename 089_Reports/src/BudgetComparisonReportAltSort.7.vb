@@ -18,6 +18,8 @@ Partial Public Class BudgetComparisonReportAltSort
         Amount
         Percent
         Both
+    ' Names the 005 (Caliber) files use.
+    ActualVsBudget = 3
     End Enum
 
     ''' <summary>

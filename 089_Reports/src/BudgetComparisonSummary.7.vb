@@ -11,6 +11,8 @@ Partial Public Class BudgetComparisonSummary
         Amount
         Percent
         Both
+    ' Names the 005 (Caliber) files use.
+    ActualVsBudget = 3
     End Enum
 
 #Region "Totals"

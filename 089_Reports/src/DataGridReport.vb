@@ -8,6 +8,11 @@ Imports System.Windows.Forms
 Partial Public Class DataGridReport
     Inherits CommonClasses.ReportBase
 
+    ' The kinds of grid report the 005 (Caliber) forms name when they build one (passed as nuym).
+    Public Enum DataGridReportTypes
+        CostCenterReport
+    End Enum
+
     Private mFormsDG As DataGridView
     Private mDXDG1 As Object
 

@@ -17,6 +17,10 @@ Public Class DataTableReport
         ReportTitle = sReportTitle
         ReportSubTitle = reportSecondLine
     End Sub
+    ' The 005 directory-listing reports give a title only: no second line.
+    Sub New(_cp As CaliberData.ConnectionParameters, ByVal dt As DataTable, sReportTitle As String)
+        Me.New(_cp, dt, sReportTitle, "")
+    End Sub
     Public Overrides ReadOnly Property ReportName() As String
         Get
             Return Functions.FilterFilename(ReportTitle)

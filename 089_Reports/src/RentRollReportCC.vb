@@ -13,6 +13,8 @@ Public Class RentRollReportCC : Inherits CommonClasses.ReportBase
   Private mClientMainModule As AlmeVo.Enums.CaliberMainModules
   Private mARCostCenterCbos As ArrayList
   Private mPageBreakByCostCenter As Boolean = False
+  ' Set by the whole-client rent roll (RentRollReport): its one section loads all the client's units.
+  Private mWholeClient As Boolean = False
 
   Public Sub New(ByVal _cp As CaliberData.ConnectionParameters, ByVal iClientID As Integer, ByVal eClientMainModule As AlmeVo.Enums.CaliberMainModules, ByVal sReportName As String, ByVal sClientName As String, ByVal dAsOfDate As Date, ByVal lCostCenters As ArrayList, ByVal bPageBreakByCostCenter As Boolean)
     MyBase.New(_cp, AlmeVo.Enums.ReportTypes.RentRollReportByCostCenter)
@@ -38,6 +40,22 @@ Public Class RentRollReportCC : Inherits CommonClasses.ReportBase
     mARCostCenterCbos = lCostCenters
     mPageBreakByCostCenter = bPageBreakByCostCenter
     mURD = uURD
+  End Sub
+
+  ''' <summary>
+  ''' The whole-client rent roll (RentRollReport): one section, titled by the client, with the same
+  ''' layout and billing shares, loaded without the cost-centre filter.
+  ''' </summary>
+  Protected Sub New(ByVal _cp As CaliberData.ConnectionParameters, ByVal iClientID As Integer, ByVal eClientMainModule As AlmeVo.Enums.CaliberMainModules, ByVal sReportName As String, ByVal sClientName As String, ByVal dAsOfDate As Date, ByVal uURD As UserReportDefinition, ByVal rt As AlmeVo.Enums.ReportTypes)
+    MyBase.New(_cp, rt)
+    ClientID = iClientID
+    ReportTitle = sReportName
+    ClientName = sClientName
+    mASOfDate = dAsOfDate
+    mClientMainModule = eClientMainModule
+    mARCostCenterCbos = New ArrayList From {New SharedObjects.ComboObj(0, sClientName)}
+    mURD = uURD
+    mWholeClient = True
   End Sub
 
   Public Overrides ReadOnly Property ReportName() As String
@@ -701,11 +719,17 @@ Public Class RentRollReportCC : Inherits CommonClasses.ReportBase
       Dim dDateFrom As Date = New Date(mASOfDate.Year, mASOfDate.Month, 1, 0, 0, 0)
       Dim sSQL As String = ""
       mASOfDate = New Date(mASOfDate.Year, mASOfDate.Month, mASOfDate.Day, 0, 0, 0)
+      If mWholeClient Then
+        ' The same data for all the client's units: the procedure without the cost-centre argument.
+        Dim params() As OleDb.OleDbParameter = {New OleDb.OleDbParameter("@ClientID", Me.ClientID), New OleDb.OleDbParameter("@AsOfDate", mASOfDate), New OleDb.OleDbParameter("@DateFrom", dDateFrom)}
+        If Not Globals.DT.ExecuteSPFill("LoadRentRollReportData", params, "data", mDS, erMsg) Then Return False
+      Else
       sSQL = "EXEC [LoadRentRollReportDataForCC] " & AlmeVo.xNullFunctions.iNull(Me.ClientID) & ", " & AlmeVo.xNullFunctions.dNull(mASOfDate, 1) & "," & AlmeVo.xNullFunctions.dNull(dDateFrom, 1) & "," & cbo.ID
 
       ' Table 0 ("data") holds one row per unit and table 1 holds their billing records, matched
       ' by ItemID = UnitID. The code below relies on this table order.
       If Not Globals.DT.SelectFillDataset(sSQL, "data", mDS, erMsg) Then Return False
+      End If
       For Each drow As DataRow In mDS.Tables(0).Rows
         'Cleared out BillingRecord temporary variable for each unit
         Dim decUnitAmount As Decimal = 0

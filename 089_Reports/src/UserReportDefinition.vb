@@ -2215,5 +2215,24 @@ Public Class UserReportDefinition
         ARAgingDetailDescription
         ARAgingDetailBalance
         ARAgingDetailAmount
+    ' Names the 005 (Caliber) files use.
+    Account = 288
+    Address1 = 289
+    City = 290
+    DisplayName = 291
+    Email1 = 292
+    EscrowDate = 293
+    FirstName = 294
+    FirstName2 = 295
+    HomePhone = 296
+    LastName = 297
+    LastName2 = 298
+    LotNumber = 299
+    PreviousOwner = 300
+    ProcessDate = 301
+    ResaleDate = 302
+    State = 303
+    UnitZip = 304
+    Zip = 305
     End Enum
 End Class

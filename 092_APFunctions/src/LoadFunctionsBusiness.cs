@@ -979,6 +979,7 @@ namespace APFunctions
                     oAcc.BankID = (int)dr["BankID"];
                     oAcc.Description = (string)dr["Description"];
                     oAcc.UseAdvancedIntegration = Convert.ToBoolean(dr["UseAdvancedIntegration"]);
+                    if (dr.Table.Columns.Contains("PaymentTypeID") && dr["PaymentTypeID"] != DBNull.Value) oAcc.PaymentTypeID = Convert.ToInt32(dr["PaymentTypeID"]);
 
                     lGLAccounts.Add(oAcc);
                 }

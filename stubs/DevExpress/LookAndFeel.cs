@@ -73,6 +73,7 @@ namespace DevExpress.Skins
     /// <summary>A named set of skin elements; unknown names give a new element with system colours.</summary>
     public class Skin
     {
+        public string Name { get; internal set; } = "";
         readonly System.Collections.Generic.Dictionary<string, SkinElement> elements = new System.Collections.Generic.Dictionary<string, SkinElement>();
         public SkinElement this[string name]
         {
@@ -95,7 +96,7 @@ namespace DevExpress.Skins
         public static Skin GetSkin(LookAndFeel.UserLookAndFeel lookAndFeel)
         {
             string name = lookAndFeel?.ActiveSkinName ?? "";
-            if (!skins.TryGetValue(name, out var s)) skins[name] = s = new Skin();
+            if (!skins.TryGetValue(name, out var s)) skins[name] = s = new Skin { Name = name };
             return s;
         }
     }
@@ -105,5 +106,62 @@ namespace DevExpress.Skins
         public const string SkinForm = "Form";
         public const string SkinLabel = "Label";
         public static Skin GetSkin(LookAndFeel.UserLookAndFeel lookAndFeel) => GridSkins.GetSkin(lookAndFeel);
+    }
+}
+
+namespace DevExpress.LookAndFeel
+{
+    /// <summary>The component that holds the application's default look (UserLookAndFeel.Default).</summary>
+    public class DefaultLookAndFeel : System.ComponentModel.Component
+    {
+        public DefaultLookAndFeel() { }
+        public DefaultLookAndFeel(System.ComponentModel.IContainer container) : this() { container?.Add(this); }
+        public UserLookAndFeel LookAndFeel => UserLookAndFeel.Default;
+    }
+}
+
+namespace DevExpress.Skins.Info
+{
+    /// <summary>Names a skin kept as XML resources in an assembly (the stand-in paints with WinForms, so only the name is used).</summary>
+    public class SkinBlobXmlCreator
+    {
+        public SkinBlobXmlCreator(string skinName, string skinResourcePath, System.Reflection.Assembly assembly, object extraInfo)
+        {
+            SkinName = skinName; ResourcePath = skinResourcePath; Assembly = assembly;
+        }
+        public string SkinName { get; }
+        public string ResourcePath { get; }
+        public System.Reflection.Assembly Assembly { get; }
+    }
+}
+
+namespace DevExpress.Skins
+{
+    /// <summary>The registered skins: a registered name can then be set as a look's SkinName.</summary>
+    public class SkinManager
+    {
+        public static SkinManager Default { get; } = new SkinManager();
+        readonly System.Collections.Generic.List<string> names = new System.Collections.Generic.List<string>();
+        public static bool FormSkinsEnabled { get; private set; }
+        /// <summary>Lets forms paint their title bars in the skin.</summary>
+        public static void EnableFormSkins() => FormSkinsEnabled = true;
+        public static void DisableFormSkins() => FormSkinsEnabled = false;
+        public void RegisterSkin(Info.SkinBlobXmlCreator creator) { if (creator != null && !names.Contains(creator.SkinName)) names.Add(creator.SkinName); }
+        public System.Collections.Generic.IReadOnlyList<string> SkinNames => names;
+    }
+}
+
+namespace DevExpress.LookAndFeel.Design
+{
+    /// <summary>Runs the application's look set-up (such as registering its skins) once, before the first form builds.</summary>
+    public static class ApplicationSettingsHelper
+    {
+        static bool loaded;
+        public static void LoadSettings(Action setup)
+        {
+            if (loaded) return;
+            loaded = true;
+            setup?.Invoke();
+        }
     }
 }

@@ -79,6 +79,8 @@ namespace DevExpress.Utils
         public Color BorderColor { get => border; set { border = value; Options.UseBorderColor = !value.IsEmpty; RaiseChanged(); } }
         public System.Drawing.Drawing2D.LinearGradientMode GradientMode { get; set; }
         public Image Image { get; set; }
+        /// <summary>Where the appearance's Image stands in the painted area.</summary>
+        public ContentAlignment ImageAlign { get; set; } = ContentAlignment.MiddleCenter;
         public void Assign(AppearanceObject source)
         {
             if (source == null) return;
@@ -262,6 +264,8 @@ namespace DevExpress.Utils
     public delegate void HyperlinkClickEventHandler(object sender, HyperlinkClickEventArgs e);
 
     /// <summary>Tooltips shown for controls; built on the WinForms ToolTip.</summary>
+    public enum ToolTipIconType { None = 0, Application, Asterisk, Error, Exclamation, Hand, Information, Question, Warning, WindLogo }
+
     public class ToolTipController : Component
     {
         readonly ToolTip tip = new ToolTip();
@@ -298,6 +302,26 @@ namespace DevExpress.Utils
         }
         public int AutoPopDelay { get => tip.AutoPopDelay; set => tip.AutoPopDelay = value; }
         public void SetToolTip(Control control, string text) => tip.SetToolTip(control, text);
+        readonly Dictionary<Control, string> titles = new Dictionary<Control, string>();
+        readonly Dictionary<Control, ToolTipIconType> icons = new Dictionary<Control, ToolTipIconType>();
+        bool popupHooked;
+        /// <summary>The bold title shown above the control's hint.</summary>
+        public void SetTitle(Control control, string title) { titles[control] = title ?? ""; HookPopup(); }
+        public void SetToolTipIconType(Control control, ToolTipIconType type) { icons[control] = type; HookPopup(); }
+        public bool AllowHtmlText { get; set; }
+        void HookPopup()
+        {
+            if (popupHooked) return;
+            popupHooked = true;
+            tip.Popup += (s, e) =>
+            {
+                var c = e.AssociatedControl;
+                tip.ToolTipTitle = c != null && titles.TryGetValue(c, out var t) ? t : "";
+                var icon = c != null && icons.TryGetValue(c, out var i) ? i : ToolTipIconType.None;
+                tip.ToolTipIcon = icon == ToolTipIconType.Error ? ToolTipIcon.Error : icon == ToolTipIconType.Warning || icon == ToolTipIconType.Exclamation ? ToolTipIcon.Warning
+                    : icon == ToolTipIconType.Information || icon == ToolTipIconType.Asterisk ? ToolTipIcon.Info : ToolTipIcon.None;
+            };
+        }
         public string GetToolTip(Control control) => tip.GetToolTip(control);
         public void ShowHint(string text, Point location) { var f = Form.ActiveForm; if (f != null) tip.Show(text, f, f.PointToClient(location)); }
         public void HideHint() { var f = Form.ActiveForm; if (f != null) tip.Hide(f); }
@@ -373,6 +397,8 @@ namespace DevExpress.Utils.Menu
         public DXMenuItem(string caption, EventHandler click, Image image) : this(caption, click) { Image = image; }
         public string Caption { get; set; }
         public Image Image { get; set; }
+        public DXMenuItemImageOptions ImageOptions => imageOptions ?? (imageOptions = new DXMenuItemImageOptions(this));
+        DXMenuItemImageOptions imageOptions;
         public bool Enabled { get; set; } = true;
         public bool Visible { get; set; } = true;
         public bool BeginGroup { get; set; }
@@ -385,6 +411,13 @@ namespace DevExpress.Utils.Menu
             var t = new ToolStripMenuItem(Caption, Image, (s, e) => PerformClick()) { Enabled = Enabled, Visible = Visible, Tag = this };
             return t;
         }
+    }
+
+    public class DXMenuItemImageOptions
+    {
+        readonly DXMenuItem item;
+        internal DXMenuItemImageOptions(DXMenuItem item) { this.item = item; }
+        public Image Image { get => item.Image; set => item.Image = value; }
     }
 
     public class DXMenuCheckItem : DXMenuItem

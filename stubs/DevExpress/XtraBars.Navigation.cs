@@ -30,7 +30,7 @@ namespace DevExpress.XtraBars.Navigation
         string text = "";
         internal AccordionControlElementCollection Owner;
         internal TreeNode Node;
-        public AccordionControlElement() { Elements.Changed += (s, e) => Changed(); }
+        public AccordionControlElement() { Elements.Changed += (s, e) => { foreach (var c in Elements) c.OwnerElement = this; Changed(); }; }
         public AccordionControlElement(ElementStyle style) : this() { Style = style; }
         public string Name { get; set; } = "";
         public string Text { get => text; set { text = value ?? ""; if (Node != null) Node.Text = text; } }
@@ -38,6 +38,11 @@ namespace DevExpress.XtraBars.Navigation
         public object Tag { get; set; }
         public bool Expanded { get; set; }
         public bool Visible { get; set; } = true;
+        bool enabled = true;
+        /// <summary>A disabled element is greyed and cannot be selected.</summary>
+        public bool Enabled { get => enabled; set { enabled = value; if (Node != null) Node.ForeColor = value ? System.Drawing.Color.Empty : System.Drawing.SystemColors.GrayText; } }
+        /// <summary>The group element that holds this one (null for a top-level element).</summary>
+        public AccordionControlElement OwnerElement { get; internal set; }
         public AccordionControlElementCollection Elements { get; } = new AccordionControlElementCollection();
         internal event EventHandler ElementsChanged;
         void Changed() => ElementsChanged?.Invoke(this, EventArgs.Empty);
@@ -50,6 +55,16 @@ namespace DevExpress.XtraBars.Navigation
     }
     public delegate void SelectedElementChangedEventHandler(object sender, SelectedElementChangedEventArgs e);
 
+    /// <summary>Raised when an element is clicked, before it is selected; Handled keeps the selection as it is.</summary>
+    public class ElementClickEventArgs : EventArgs
+    {
+        public ElementClickEventArgs(AccordionControlElement element, MouseButtons button) { Element = element; MouseButton = button; }
+        public AccordionControlElement Element { get; }
+        public MouseButtons MouseButton { get; }
+        public bool Handled { get; set; }
+    }
+    public delegate void ElementClickEventHandler(object sender, ElementClickEventArgs e);
+
     public class AccordionControl : Control, ISupportInitialize
     {
         readonly TreeView tree = new TreeView { Dock = DockStyle.Fill, HideSelection = false, FullRowSelect = true, ShowLines = false };
@@ -59,6 +74,16 @@ namespace DevExpress.XtraBars.Navigation
         {
             Controls.Add(tree);
             Elements.Changed += (s, e) => Rebuild();
+            tree.BeforeSelect += (s, e) =>
+            {
+                if (e.Action != TreeViewAction.ByMouse && e.Action != TreeViewAction.ByKeyboard) return;
+                var el = e.Node?.Tag as AccordionControlElement;
+                if (el == null) return;
+                if (!el.Enabled) { e.Cancel = true; return; }
+                var a = new ElementClickEventArgs(el, e.Action == TreeViewAction.ByMouse ? MouseButtons.Left : MouseButtons.None);
+                ElementClick?.Invoke(this, a);
+                if (a.Handled) e.Cancel = true;
+            };
             tree.AfterSelect += (s, e) =>
             {
                 var el = e.Node?.Tag as AccordionControlElement;
@@ -72,6 +97,7 @@ namespace DevExpress.XtraBars.Navigation
         public bool AllowItemSelection { get; set; }
         public XtraEditors.IStyleController StyleController { get; set; }
         public event SelectedElementChangedEventHandler SelectedElementChanged;
+        public event ElementClickEventHandler ElementClick;
         public AccordionControlElement SelectedElement
         {
             get => selected;
@@ -95,7 +121,7 @@ namespace DevExpress.XtraBars.Navigation
         void Add(TreeNodeCollection nodes, AccordionControlElement el)
         {
             if (!el.Visible) return;
-            el.Node = new TreeNode(el.Text) { Tag = el };
+            el.Node = new TreeNode(el.Text) { Tag = el, ForeColor = el.Enabled ? System.Drawing.Color.Empty : System.Drawing.SystemColors.GrayText };
             el.ElementsChanged -= OnElementsChanged;
             el.ElementsChanged += OnElementsChanged;
             nodes.Add(el.Node);

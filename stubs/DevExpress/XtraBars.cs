@@ -15,10 +15,17 @@ using DevExpress.XtraEditors.Repository;
 namespace DevExpress.XtraBars
 {
     public enum BarDockStyle { None = 0, Left, Top, Right, Bottom, Standalone }
-    public enum BarItemLinkAlignment { Default = 0, Left, Right }
+    public enum BarItemLinkAlignment { Default = 0, Left, Right, Near = Left, Far = Right }
     public enum BarItemVisibility { Always = 0, Never, OnlyInCustomizing, OnlyInRuntime }
     public enum BarButtonStyle { Default = 0, Check, DropDown, CheckDropDown }
     public enum BarItemPaintStyle { Standard = 0, Caption, CaptionGlyph, CaptionInMenu }
+
+    /// <summary>An item's shortcut keys.</summary>
+    public class BarShortcut : KeyShortcut
+    {
+        public BarShortcut(Keys key) : base(key) { }
+        public BarShortcut(Keys key1, Keys key2) : base(key1 | key2) { }
+    }
 
     public class ItemClickEventArgs : EventArgs
     {
@@ -49,7 +56,13 @@ namespace DevExpress.XtraBars
     /// <summary>A strip area at one side of the manager's form that holds bars.</summary>
     public class BarDockControl : Panel
     {
-        public BarDockControl() { AutoSize = true; AutoSizeMode = AutoSizeMode.GrowAndShrink; }
+        public BarDockControl()
+        {
+            AutoSize = true; AutoSizeMode = AutoSizeMode.GrowAndShrink;
+            Appearance.Changed += (s, e) => { if (Appearance.Options.UseBackColor) BackColor = Appearance.BackColor; };
+        }
+        /// <summary>The dock control's look; its back colour paints the area behind the bars.</summary>
+        public AppearanceObject Appearance { get; } = new AppearanceObject();
         public BarManager Manager { get; set; }
     }
 
@@ -107,8 +120,18 @@ namespace DevExpress.XtraBars
         /// <summary>The editors' repository items that the manager's BarEditItems use.</summary>
         public RepositoryItemCollection RepositoryItems { get; } = new RepositoryItemCollection();
         public Bar MainMenu { get; set; }
+        /// <summary>The font of the captions of the dock manager's tabbed panels.</summary>
+        public Font DockWindowTabFont { get; set; }
+        public bool AllowMoveBarOnToolbar { get; set; } = true;
+        /// <summary>The highlighted and pressed links of the manager's bars and menus.</summary>
+        internal DevExpress.XtraBars.ViewInfo.BarSelectionInfo SelectionInfo => selectionInfo ?? (selectionInfo = new DevExpress.XtraBars.ViewInfo.BarSelectionInfo(this));
+        DevExpress.XtraBars.ViewInfo.BarSelectionInfo selectionInfo;
+        /// <summary>The dock manager of the same form (its panels' menus use this manager).</summary>
+        public DevExpress.XtraBars.Docking.DockManager DockManager { get; set; }
         public Bar StatusBar { get; set; }
         public event ItemClickEventHandler ItemClick;
+        /// <summary>The link whose click is being handled (set before ItemPress and ItemClick are raised).</summary>
+        public BarItemLink PressedLink { get; internal set; }
         internal void RaiseItemClick(ItemClickEventArgs e) => ItemClick?.Invoke(this, e);
         /// <summary>The control that hosts the bars; its Controls get the dock controls.</summary>
         public Control Form
@@ -120,10 +143,50 @@ namespace DevExpress.XtraBars
                 if (form != null) foreach (var d in DockControls) if (d.Parent == form) form.Controls.Remove(d);
                 form = value;
                 if (form != null) foreach (var d in DockControls) if (!(d is StandaloneBarDockControl)) form.Controls.Add(d);
+                HookShortcuts();
             }
         }
         public void BeginInit() { }
         public void EndInit() { }
+        /// <summary>Keys pressed in the manager's form click the enabled item whose ItemShortcut they are
+        /// (one message filter serves every manager, so the form's own key handling is left alone).</summary>
+        void HookShortcuts()
+        {
+            if (form == null) return;
+            lock (ShortcutFilter.Managers) if (!ShortcutFilter.Managers.Contains(this)) ShortcutFilter.Managers.Add(this);
+            ShortcutFilter.Install();
+        }
+        protected override void Dispose(bool disposing)
+        {
+            if (disposing) lock (ShortcutFilter.Managers) ShortcutFilter.Managers.Remove(this);
+            base.Dispose(disposing);
+        }
+        internal bool ProcessShortcut(Keys keyData, IntPtr target)
+        {
+            if (keyData == Keys.None || form == null || form.IsDisposed) return false;
+            var top = form as Form ?? form.FindForm();
+            // the key must come to a control of the manager's own form
+            if (top == null || !form.Visible || Control.FromChildHandle(target)?.FindForm() != top) return false;
+            var item = Items.Cast<BarItem>().FirstOrDefault(i => i.Enabled && i.ItemShortcut != null && i.ItemShortcut.Key == keyData && i.Visibility != BarItemVisibility.Never);
+            if (item == null) return false;
+            item.PerformClick();
+            return true;
+        }
+        sealed class ShortcutFilter : IMessageFilter
+        {
+            internal static readonly List<BarManager> Managers = new List<BarManager>();
+            static bool installed;
+            internal static void Install() { if (installed) return; installed = true; Application.AddMessageFilter(new ShortcutFilter()); }
+            public bool PreFilterMessage(ref Message m)
+            {
+                const int WM_KEYDOWN = 0x100, WM_SYSKEYDOWN = 0x104;
+                if (m.Msg != WM_KEYDOWN && m.Msg != WM_SYSKEYDOWN) return false;
+                var keyData = (Keys)(int)(long)m.WParam | Control.ModifierKeys;
+                BarManager[] all; lock (Managers) all = Managers.ToArray();
+                foreach (var bm in all) if (bm.ProcessShortcut(keyData, m.HWnd)) return true;
+                return false;
+            }
+        }
         public void BeginUpdate() { }
         public void EndUpdate() { }
         public void ForceInitialize() { }
@@ -197,6 +260,8 @@ namespace DevExpress.XtraBars
         public bool DrawDragBorder { get; set; } = true;
         public bool MultiLine { get; set; }
         public bool DrawBorder { get; set; } = true;
+        /// <summary>Whether a status bar draws the form's size grip at its right end.</summary>
+        public bool DrawSizeGrip { get; set; }
     }
 
     /// <summary>A toolbar: a WinForms ToolStrip shown in the manager's dock control for its DockStyle.</summary>
@@ -204,7 +269,21 @@ namespace DevExpress.XtraBars
     {
         BarManager manager; BarDockStyle dockStyle = BarDockStyle.Top;
         internal readonly ToolStrip Strip = new ToolStrip { GripStyle = ToolStripGripStyle.Hidden, Dock = System.Windows.Forms.DockStyle.Top };
-        public Bar() { ItemLinks = new BarItemLinkCollection(this); }
+        public Bar()
+        {
+            ItemLinks = new BarItemLinkCollection(this);
+            // the designer's links stand on the bar in their order, each starting a group where it says so
+            LinksPersistInfo.Added = infos =>
+            {
+                foreach (var p in infos)
+                {
+                    if (p?.Item == null) continue;
+                    var link = ItemLinks.Add(p.Item);
+                    link.BeginGroup = p.BeginGroup;
+                    if (!p.Visible && link.ToolItem != null) link.ToolItem.Visible = false;
+                }
+            };
+        }
         public Bar(BarManager manager) : this() { Manager = manager; }
         /// <summary>Where and how large the bar stands when floated (the bars here stay docked).</summary>
         public Point FloatLocation { get; set; }
@@ -218,6 +297,17 @@ namespace DevExpress.XtraBars
         public OptionsBar OptionsBar { get; } = new OptionsBar();
         public BarItemLinkCollection ItemLinks { get; }
         public LinksInfo LinksPersistInfo { get; } = new LinksInfo();
+        /// <summary>The bar's look; its Normal back colour paints the strip.</summary>
+        public BarItemAppearances BarAppearance { get; } = new BarItemAppearances();
+        int updating;
+        /// <summary>Holds the strip's layout while many links change.</summary>
+        public void BeginUpdate() { if (updating++ == 0) Strip.SuspendLayout(); }
+        public void EndUpdate()
+        {
+            if (updating == 0 || --updating > 0) return;
+            if (BarAppearance.Normal.Options.UseBackColor || BarAppearance.Normal.BackColor != Color.Empty) Strip.BackColor = BarAppearance.Normal.BackColor;
+            Strip.ResumeLayout(true);
+        }
         public BarManager Manager { get => manager; set { manager = value; if (value != null && !value.Bars.Contains(this)) value.Bars.Add(this); Place(); } }
         public BarDockStyle DockStyle { get => dockStyle; set { dockStyle = value; Place(); } }
         StandaloneBarDockControl standalone;
@@ -241,6 +331,12 @@ namespace DevExpress.XtraBars
     {
         public LinkPersistInfo(BarItem item) { Item = item; }
         public LinkPersistInfo(BarItem item, bool beginGroup) { Item = item; BeginGroup = beginGroup; }
+        /// <summary>A link whose paint style (where userDefine names it) is its own.</summary>
+        public LinkPersistInfo(BarLinkUserDefines userDefine, BarItem item, BarItemPaintStyle paintStyle)
+        {
+            Item = item; UserDefine = userDefine;
+            if ((userDefine & BarLinkUserDefines.PaintStyle) != 0 && item != null) item.PaintStyle = paintStyle;
+        }
         /// <summary>The designer's full form: the link's own caption and width are taken only where userDefine names them.</summary>
         public LinkPersistInfo(BarLinkUserDefines userDefine, BarItem item, string caption, bool beginGroup, bool visible, bool mostRecentlyUsed, int width, System.Drawing.Image glyph = null, BarItemPaintStyle paintStyle = default(BarItemPaintStyle), string keyTip = "", string dropDownKeyTip = "")
         {
@@ -258,7 +354,10 @@ namespace DevExpress.XtraBars
 
     public class LinksInfo : List<LinkPersistInfo>
     {
-        public new void AddRange(IEnumerable<LinkPersistInfo> items) => base.AddRange(items);
+        /// <summary>Told of the entries the designer adds (a bar shows them as links).</summary>
+        internal Action<IEnumerable<LinkPersistInfo>> Added;
+        public new void AddRange(IEnumerable<LinkPersistInfo> items) { var l = items.ToList(); base.AddRange(l); Added?.Invoke(l); }
+        public new void Add(LinkPersistInfo item) { base.Add(item); Added?.Invoke(new[] { item }); }
     }
 
     /// <summary>One place where an item is shown: a ToolStripItem on a bar.</summary>
@@ -285,31 +384,54 @@ namespace DevExpress.XtraBars
         public void HideHint() { if (ToolItem != null) ToolItem.ToolTipText = ""; }
         public void ShowHint() { if (ToolItem != null) ToolItem.ToolTipText = Item.Hint; }
         public void PerformClick() => Item.PerformClick(this);
+        /// <summary>Moves the keyboard focus to the link (into its editor, for an edit item).</summary>
+        public void Focus()
+        {
+            if (ToolItem is ToolStripControlHost h) { h.Control.Focus(); return; }
+            ToolItem?.Owner?.Focus();
+            ToolItem?.Select();
+        }
         public Rectangle ScreenBounds => ToolItem?.Owner == null ? Rectangle.Empty : ToolItem.Owner.RectangleToScreen(ToolItem.Bounds);
     }
+
+    public class BarButtonItemLink : BarItemLink { internal BarButtonItemLink(BarItem item, Bar bar) : base(item, bar) { } }
+    public class BarCheckItemLink : BarItemLink { internal BarCheckItemLink(BarItem item, Bar bar) : base(item, bar) { } }
+    public class BarSubItemLink : BarItemLink { internal BarSubItemLink(BarItem item, Bar bar) : base(item, bar) { } }
+    public class BarLargeButtonItemLink : BarButtonItemLink { internal BarLargeButtonItemLink(BarItem item, Bar bar) : base(item, bar) { } }
 
     public class BarItemLinkCollection : IEnumerable<BarItemLink>, IEnumerable
     {
         readonly Bar bar;
         readonly List<BarItemLink> list = new List<BarItemLink>();
+        readonly Action cleared;
         internal BarItemLinkCollection(Bar bar) { this.bar = bar; }
+        /// <summary>The links of a menu (a sub-item or popup menu): no bar; Clear also empties the menu's own item lists.</summary>
+        internal BarItemLinkCollection(Action cleared) { this.cleared = cleared; }
+        /// <summary>Gives each of the items that has no link here yet a link at the end.</summary>
+        internal void Sync(IEnumerable<BarItem> items, LinksInfo persisted = null)
+        {
+            foreach (var i in items)
+                if (i != null && !list.Any(l => l.Item == i))
+                    Insert(list.Count, i).BeginGroup = persisted != null && persisted.Any(p => p.Item == i && p.BeginGroup);
+        }
         public int Count => list.Count;
         public BarItemLink this[int index] => list[index];
         public int IndexOf(BarItemLink link) => list.IndexOf(link);
         public BarItemLink Add(BarItem item) => Insert(list.Count, item);
         internal BarItemLink Insert(int index, BarItem item)
         {
-            var link = new BarItemLink(item, bar);
-            link.ToolItem = item.CreateToolItem(link);
+            var link = item.CreateLink(bar);
             list.Insert(index, link);
+            if (bar == null) return link;
+            link.ToolItem = item.CreateToolItem(link);
             bar.Strip.Items.Insert(Math.Min(index, bar.Strip.Items.Count), link.ToolItem);
             item.Links.Add(link);
             item.ApplyToLink(link);
             if (bar.Manager != null && !bar.Manager.Items.Contains(item)) bar.Manager.Items.Add(item);
             return link;
         }
-        public void Remove(BarItemLink link) { list.Remove(link); bar.Strip.Items.Remove(link.ToolItem); link.Item.Links.Remove(link); }
-        public void Clear() { foreach (var l in list.ToArray()) Remove(l); }
+        public void Remove(BarItemLink link) { list.Remove(link); if (bar == null) return; bar.Strip.Items.Remove(link.ToolItem); link.Item.Links.Remove(link); }
+        public void Clear() { foreach (var l in list.ToArray()) Remove(l); cleared?.Invoke(); }
         public IEnumerator<BarItemLink> GetEnumerator() => list.GetEnumerator();
         IEnumerator IEnumerable.GetEnumerator() => list.GetEnumerator();
     }
@@ -331,7 +453,10 @@ namespace DevExpress.XtraBars
         public Image LargeImage { get => owner.LargeGlyph; set => owner.LargeGlyph = value; }
         public int ImageIndex { get; set; } = -1;
         public ImageUri ImageUri => owner.ImageUri;
-        public Image SvgImage { get; set; }
+        public DevExpress.Utils.Svg.SvgImage SvgImage { get; set; }
+        public Size SvgImageSize { get; set; }
+        /// <summary>Whether a link with no image keeps an empty image space (kept as set).</summary>
+        public DefaultBoolean AllowStubGlyph { get; set; }
     }
 
     /// <summary>A command shown on bars through its links. Property changes reach every link.</summary>
@@ -340,7 +465,8 @@ namespace DevExpress.XtraBars
         string caption = "", hint = ""; bool enabled = true; Image glyph;
         BarItemVisibility visibility = BarItemVisibility.Always;
         public BarItem() { ImageOptions = new BarItemImageOptions(this); }
-        internal readonly List<BarItemLink> Links = new List<BarItemLink>();
+        /// <summary>The links that show the item on bars.</summary>
+        public readonly List<BarItemLink> Links = new List<BarItemLink>();
         public BarManager Manager { get; set; }
         public int Id { get; set; }
         public string Name { get; set; } = "";
@@ -349,10 +475,16 @@ namespace DevExpress.XtraBars
         public BarItemAppearances ItemAppearance { get; } = new BarItemAppearances();
         public ImageUri ImageUri { get; set; } = new ImageUri();
         public BarItemLinkAlignment Alignment { get; set; }
+        /// <summary>The sizes a ribbon may show the item in.</summary>
+        public DevExpress.XtraBars.Ribbon.RibbonItemStyles RibbonStyle { get; set; }
         public BarItemPaintStyle PaintStyle { get; set; }
         public DevExpress.XtraEditors.Controls.BorderStyles Border { get; set; }
         public bool AllowRightClickInMenu { get; set; } = true;
+        /// <summary>Keys that click the item while its manager's form is active.</summary>
         public KeyShortcut ItemShortcut { get; set; }
+        /// <summary>Whether menu links show the shortcut beside the caption.</summary>
+        public DefaultBoolean ShowItemShortcut { get => showShortcut; set { showShortcut = value; Update(); } }
+        DefaultBoolean showShortcut = DefaultBoolean.Default;
         public SuperToolTip SuperTip { get; set; }
         public string Description { get; set; }
         public Image LargeGlyph { get; set; }
@@ -371,6 +503,7 @@ namespace DevExpress.XtraBars
         public event ItemClickEventHandler ItemClick;
         public event ItemClickEventHandler ItemPress;
         void Update() { foreach (var l in Links) ApplyToLink(l); }
+        internal virtual BarItemLink CreateLink(Bar bar) => new BarItemLink(this, bar);
         internal virtual ToolStripItem CreateToolItem(BarItemLink link)
         {
             var t = new ToolStripButton { DisplayStyle = ToolStripItemDisplayStyle.ImageAndText };
@@ -382,7 +515,7 @@ namespace DevExpress.XtraBars
             var t = link.ToolItem;
             if (t == null) return;
             t.Text = caption; t.ToolTipText = hint; t.Enabled = enabled; t.Image = glyph; t.AccessibleName = accessibleName;
-            if (t is ToolStripMenuItem mi) mi.ShortcutKeyDisplayString = shortcutText;
+            if (t is ToolStripMenuItem mi) mi.ShortcutKeyDisplayString = shortcutText ?? (showShortcut != DefaultBoolean.False && ItemShortcut != null && ItemShortcut.IsExist ? ItemShortcut.ToString() : null);
             t.Visible = visibility != BarItemVisibility.Never;
             t.Alignment = Alignment == BarItemLinkAlignment.Right ? ToolStripItemAlignment.Right : ToolStripItemAlignment.Left;
             if (link.Separator != null) link.Separator.Visible = t.Visible;
@@ -393,6 +526,8 @@ namespace DevExpress.XtraBars
         {
             if (!enabled) return;
             var e = new ItemClickEventArgs(this, link);
+            var manager = Manager ?? link?.Bar?.Manager;
+            if (manager != null) manager.PressedLink = link;
             ItemPress?.Invoke(this, e);
             OnClick(e);
             ItemClick?.Invoke(this, e);
@@ -402,17 +537,51 @@ namespace DevExpress.XtraBars
     }
 
     /// <summary>A push button item; with ButtonStyle Check, a click toggles Down and raises DownChanged.</summary>
-    public class BarButtonItem : BarItem
+    /// <summary>The common base of button and check items: items of one GroupIndex (not 0) act as a radio group.</summary>
+    public class BarBaseButtonItem : BarItem
+    {
+        public int GroupIndex { get; set; }
+        public bool AllowAllUp { get; set; }
+    }
+
+    public class BarButtonItem : BarBaseButtonItem
     {
         bool down;
         public BarButtonItem() { }
         public BarButtonItem(BarManager manager, string caption) { Caption = caption; manager?.Items.Add(this); }
         public BarButtonItem(BarManager manager, string caption, int imageIndex) : this(manager, caption) { ImageOptions.ImageIndex = imageIndex; }
-        public BarButtonStyle ButtonStyle { get; set; }
-        public bool AllowAllUp { get; set; }
-        public int GroupIndex { get; set; }
-        public PopupMenu DropDownControl { get; set; }
-        public bool ActAsDropDown { get; set; }
+        BarButtonStyle buttonStyle; PopupMenu dropDown; bool actAsDropDown;
+        public BarButtonStyle ButtonStyle { get => buttonStyle; set { buttonStyle = value; RecreateToolItems(); } }
+        internal override BarItemLink CreateLink(Bar bar) => new BarButtonItemLink(this, bar);
+        /// <summary>The menu a DropDown-style button opens from its arrow (or, with ActAsDropDown, from any click).</summary>
+        public PopupMenu DropDownControl { get => dropDown; set { dropDown = value; RecreateToolItems(); } }
+        public bool ActAsDropDown { get => actAsDropDown; set { actAsDropDown = value; RecreateToolItems(); } }
+        bool HasDropDown => dropDown != null && (buttonStyle == BarButtonStyle.DropDown || buttonStyle == BarButtonStyle.CheckDropDown);
+        internal override ToolStripItem CreateToolItem(BarItemLink link)
+        {
+            if (!HasDropDown) return base.CreateToolItem(link);
+            ToolStripDropDownItem t = actAsDropDown ? (ToolStripDropDownItem)new ToolStripDropDownButton { ShowDropDownArrow = allowDrawArrow } : new ToolStripSplitButton();
+            t.DisplayStyle = ToolStripItemDisplayStyle.ImageAndText;
+            t.DropDownItems.Add(new ToolStripSeparator());
+            t.DropDownOpening += (s, e) => MenuBuilder.Fill(t.DropDownItems, dropDown.OpenLinks());
+            t.DropDownClosed += (s, e) => dropDown.RaiseCloseUp();
+            if (t is ToolStripSplitButton split) split.ButtonClick += (s, e) => PerformClick(link);
+            return t;
+        }
+        /// <summary>Gives each link the kind of tool item the button's style now calls for.</summary>
+        void RecreateToolItems()
+        {
+            foreach (var l in Links)
+            {
+                var old = l.ToolItem; var owner = old?.Owner;
+                if (owner == null) continue;
+                int at = owner.Items.IndexOf(old);
+                owner.Items.Remove(old);
+                l.ToolItem = CreateToolItem(l);
+                owner.Items.Insert(at, l.ToolItem);
+                ApplyToLink(l);
+            }
+        }
         bool allowDrawArrow = true;
         /// <summary>Whether a drop-down button's links show their arrow.</summary>
         public bool AllowDrawArrow
@@ -432,23 +601,41 @@ namespace DevExpress.XtraBars
         }
     }
 
-    public class BarCheckItem : BarItem
+    public class BarCheckItem : BarBaseButtonItem
     {
+        internal override BarItemLink CreateLink(Bar bar) => new BarCheckItemLink(this, bar);
         bool check;
         public BarCheckItem() { }
         public BarCheckItem(BarManager manager, bool check) { this.check = check; manager?.Items.Add(this); }
         public event ItemClickEventHandler CheckedChanged;
         public bool BindableChecked { get => Checked; set => Checked = value; }
+        /// <summary>The pressed state: the same as Checked.</summary>
+        public bool Down { get => Checked; set => Checked = value; }
         public bool Checked
         {
             get => check;
-            set { if (check == value) return; check = value; foreach (var l in Links) if (l.ToolItem is ToolStripButton b) b.Checked = value; CheckedChanged?.Invoke(this, new ItemClickEventArgs(this, Links.FirstOrDefault())); }
+            set
+            {
+                if (check == value) return;
+                check = value;
+                foreach (var l in Links) if (l.ToolItem is ToolStripButton b) b.Checked = value;
+                // checking one item of a group unchecks the others of that group
+                if (value && GroupIndex != 0 && Manager != null)
+                    foreach (var other in Manager.Items.OfType<BarCheckItem>().Where(o => o != this && o.GroupIndex == GroupIndex).ToList()) other.Checked = false;
+                CheckedChanged?.Invoke(this, new ItemClickEventArgs(this, Links.FirstOrDefault()));
+            }
         }
-        protected override void OnClick(ItemClickEventArgs e) => Checked = !Checked;
+        /// <summary>A click toggles the check; in a group without AllowAllUp the checked item stays checked.</summary>
+        protected override void OnClick(ItemClickEventArgs e) { if (!(Checked && GroupIndex != 0 && !AllowAllUp)) Checked = !Checked; }
     }
 
     /// <summary>A caption that heads a group of items in a menu or bar (shown as a static label).</summary>
-    public class BarHeaderItem : BarStaticItem { }
+    /// <summary>A caption item; its Appearance font shows on its links.</summary>
+    public class BarHeaderItem : BarStaticItem
+    {
+        public BarHeaderItem() { Appearance.Changed += (s, e) => { foreach (var l in Links) if (l.ToolItem != null && Appearance.Font != null) l.ToolItem.Font = Appearance.Font; }; }
+        public AppearanceObject Appearance { get; } = new AppearanceObject();
+    }
 
     /// <summary>How a static item sizes itself in its bar.</summary>
     public enum BarStaticItemSize { None, Content, Spring }
@@ -487,10 +674,15 @@ namespace DevExpress.XtraBars
         public BarEditItem(BarManager manager, RepositoryItem edit) { Edit = edit; manager?.Items.Add(this); }
         public RepositoryItem Edit { get; set; }
         public DevExpress.Utils.EditorShowMode EditorShowMode { get; set; }
+        public DefaultBoolean AutoFillWidthInMenu { get; set; } = DefaultBoolean.Default;
         public int EditWidth { get => editWidth; set { editWidth = value; foreach (var l in Links) if (l.ToolItem is ToolStripControlHost h) h.Width = value; } }
         /// <summary>The editor's size in the bar: its width is EditWidth.</summary>
         public Size Size { get => new Size(EditWidth, editHeight); set { editHeight = value.Height; EditWidth = value.Width; } }
         int editHeight = 20;
+        public int EditHeight { get => editHeight; set => editHeight = value; }
+        /// <summary>False: the editor only shows the value (it is read-only).</summary>
+        public bool CanOpenEdit { get => canOpen; set { canOpen = value; foreach (var l in Links) if (l.ToolItem is ToolStripControlHost h && h.Control is BaseEdit be) be.Properties.ReadOnly = !value; } }
+        bool canOpen = true;
         public event EventHandler EditValueChanged;
         public object EditValue
         {
@@ -508,6 +700,7 @@ namespace DevExpress.XtraBars
             BaseEdit editor = Edit?.CreateEditor() ?? new TextEdit();
             editor.EditValue = editValue;
             editor.Width = editWidth;
+            if (!canOpen) editor.Properties.ReadOnly = true;
             editor.EditValueChanged += (s, e) => EditValue = editor.EditValue;
             return new ToolStripControlHost(editor) { Width = editWidth };
         }
@@ -521,10 +714,18 @@ namespace DevExpress.XtraBars
     }
 
     /// <summary>A sub-menu item: its links open a drop-down of the items added to it.</summary>
-    public class BarSubItem : BarItem
+    public class BarSubItem : BarLinkContainerItem
     {
         public BarSubItem() { }
         public BarSubItem(BarManager manager, string caption) { Caption = caption; manager?.Items.Add(this); }
+        internal override BarItemLink CreateLink(Bar bar) => new BarSubItemLink(this, bar);
+    }
+
+    /// <summary>An item that holds links: on a bar it opens them as a drop-down; in a menu (as a plain
+    /// container) its links stand in place of it.</summary>
+    public class BarLinkContainerItem : BarItem
+    {
+        public BarLinkContainerItem() { itemLinks = new BarItemLinkCollection(() => { SubItems.Clear(); LinksPersistInfo.Clear(); }); }
         DefaultBoolean allowDrawArrow = DefaultBoolean.Default;
         /// <summary>False hides the drop-down arrow of the item's links.</summary>
         public DefaultBoolean AllowDrawArrow
@@ -534,19 +735,137 @@ namespace DevExpress.XtraBars
         }
         public List<BarItem> SubItems { get; } = new List<BarItem>();
         public LinksInfo LinksPersistInfo { get; } = new LinksInfo();
+        readonly BarItemLinkCollection itemLinks;
+        /// <summary>The links of the sub-menu: the items added in code and by the designer, in that order.</summary>
+        public BarItemLinkCollection ItemLinks { get { itemLinks.Sync(SubItems.Concat(LinksPersistInfo.Select(p => p.Item)), LinksPersistInfo); return itemLinks; } }
         public void AddItem(BarItem item) => SubItems.Add(item);
         public void AddItems(BarItem[] items) => SubItems.AddRange(items);
+        /// <summary>Raised each time the sub-menu opens, before its entries are built.</summary>
+        public event EventHandler Popup;
+        public event EventHandler CloseUp;
+        /// <summary>Raises Popup and returns the links the opening menu shows.</summary>
+        internal virtual IEnumerable<BarItemLink> OpenLinks() { Popup?.Invoke(this, EventArgs.Empty); return ItemLinks; }
+        internal void RaiseCloseUp() => CloseUp?.Invoke(this, EventArgs.Empty);
         internal override ToolStripItem CreateToolItem(BarItemLink link)
         {
             var t = new ToolStripDropDownButton { ShowDropDownArrow = allowDrawArrow != DefaultBoolean.False };
+            t.DropDownItems.Add(new ToolStripSeparator());
+            t.DropDownOpening += (s, e) => MenuBuilder.Fill(t.DropDownItems, OpenLinks());
+            t.DropDownClosed += (s, e) => RaiseCloseUp();
+            return t;
+        }
+    }
+
+    /// <summary>Builds WinForms menu entries from bar item links; a sub-item's entry fills itself when it opens.</summary>
+    static class MenuBuilder
+    {
+        internal static void Fill(ToolStripItemCollection entries, IEnumerable<BarItemLink> links)
+        {
+            entries.Clear();
+            foreach (var link in links.ToList())
+            {
+                var i = link.Item;
+                if (i is BarLinkContainerItem inline && !(i is BarSubItem)) { Fill(entries, inline.OpenLinks(), true); continue; }
+                if (link.BeginGroup && entries.Count > 0) entries.Add(new ToolStripSeparator());
+                entries.Add(Entry(link));
+            }
+        }
+        static void Fill(ToolStripItemCollection entries, IEnumerable<BarItemLink> links, bool append)
+        {
+            foreach (var link in links.ToList())
+            {
+                if (link.BeginGroup && entries.Count > 0) entries.Add(new ToolStripSeparator());
+                entries.Add(Entry(link));
+            }
+        }
+        static ToolStripItem Entry(BarItemLink link)
+        {
+            var i = link.Item;
+            var mi = new ToolStripMenuItem(i.Caption, i.Glyph) { Enabled = i.Enabled, Visible = i.Visibility != BarItemVisibility.Never, ToolTipText = i.Hint };
+            if (i.ItemAppearance.Normal.Options.UseFont && i.ItemAppearance.Normal.Font != null) mi.Font = i.ItemAppearance.Normal.Font;
+            if (i is BarCheckItem c) mi.Checked = c.Checked;
+            else if (i is BarButtonItem b) mi.Checked = b.Down;
+            if (i is BarLinkContainerItem sub)
+            {
+                mi.DropDownItems.Add(new ToolStripSeparator());
+                mi.DropDownOpening += (s, e) => Fill(mi.DropDownItems, sub.OpenLinks());
+                mi.DropDownClosed += (s, e) => sub.RaiseCloseUp();
+            }
+            else mi.Click += (s, e) => i.PerformClick(link);
+            return mi;
+        }
+    }
+
+    /// <summary>A sub-menu that lists the manager's bars; clicking one shows or hides it.</summary>
+    public class BarToolbarsListItem : BarLinkContainerItem
+    {
+        internal override IEnumerable<BarItemLink> OpenLinks()
+        {
+            base.OpenLinks();
+            var links = new BarItemLinkCollection((Action)null);
+            if (Manager == null) return links;
+            foreach (Bar bar in Manager.Bars)
+            {
+                var b = bar;
+                var check = new BarCheckItem { Caption = string.IsNullOrEmpty(b.Text) ? b.BarName : b.Text, Checked = b.Visible };
+                check.CheckedChanged += (s, e) => b.Visible = check.Checked;
+                links.Add(check);
+            }
+            return links;
+        }
+    }
+
+    public enum BarItemCaptionAlignment { Default = 0, Left, Top, Right, Bottom }
+
+    /// <summary>A button that shows its large image with the caption beside or under it.</summary>
+    public class BarLargeButtonItem : BarButtonItem
+    {
+        BarItemCaptionAlignment captionAlignment;
+        public BarItemCaptionAlignment CaptionAlignment { get => captionAlignment; set { captionAlignment = value; foreach (var l in Links) ApplyToLink(l); } }
+        internal override BarItemLink CreateLink(Bar bar) => new BarLargeButtonItemLink(this, bar);
+        internal override void ApplyToLink(BarItemLink link)
+        {
+            base.ApplyToLink(link);
+            var t = link.ToolItem;
+            if (t == null) return;
+            if (LargeGlyph != null) t.Image = LargeGlyph;
+            t.TextImageRelation = captionAlignment == BarItemCaptionAlignment.Top ? TextImageRelation.TextAboveImage :
+                captionAlignment == BarItemCaptionAlignment.Bottom ? TextImageRelation.ImageAboveText :
+                captionAlignment == BarItemCaptionAlignment.Left ? TextImageRelation.TextBeforeImage : TextImageRelation.ImageBeforeText;
+        }
+    }
+
+    /// <summary>A check item drawn as a switch.</summary>
+    public class BarToggleSwitchItem : BarCheckItem { }
+
+    public class ListItemClickEventArgs : EventArgs
+    {
+        public ListItemClickEventArgs(int index) { Index = index; }
+        public int Index { get; }
+    }
+    public delegate void ListItemClickEventHandler(object sender, ListItemClickEventArgs e);
+
+    /// <summary>A drop-down of strings; clicking one makes it the ItemIndex and raises ListItemClick.</summary>
+    public class BarListItem : BarItem
+    {
+        int itemIndex = -1;
+        public List<object> Strings { get; } = new List<object>();
+        public bool ShowChecks { get; set; }
+        public bool ShowNumbers { get; set; }
+        public int ItemIndex { get => itemIndex; set => itemIndex = value; }
+        public event ListItemClickEventHandler ListItemClick;
+        internal override ToolStripItem CreateToolItem(BarItemLink link)
+        {
+            var t = new ToolStripDropDownButton();
+            t.DropDownItems.Add(new ToolStripSeparator());
             t.DropDownOpening += (s, e) =>
             {
                 t.DropDownItems.Clear();
-                foreach (var i in SubItems.Concat(LinksPersistInfo.Select(p => p.Item)).Distinct())
+                for (int n = 0; n < Strings.Count; n++)
                 {
-                    var mi = new ToolStripMenuItem(i.Caption, i.Glyph) { Enabled = i.Enabled, Visible = i.Visibility != BarItemVisibility.Never };
-                    var item = i;
-                    mi.Click += (s2, e2) => item.PerformClick();
+                    int index = n;
+                    var mi = new ToolStripMenuItem((ShowNumbers ? (n + 1) + " " : "") + Convert.ToString(Strings[n])) { Checked = ShowChecks && n == itemIndex };
+                    mi.Click += (s2, e2) => { itemIndex = index; ListItemClick?.Invoke(this, new ListItemClickEventArgs(index)); };
                     t.DropDownItems.Add(mi);
                 }
             };
@@ -557,8 +876,10 @@ namespace DevExpress.XtraBars
     /// <summary>A context menu of bar items, shown as a WinForms ContextMenuStrip.</summary>
     public class PopupMenu : Component, ISupportInitialize
     {
-        public PopupMenu() { }
+        readonly BarItemLinkCollection itemLinks;
+        public PopupMenu() { itemLinks = new BarItemLinkCollection(() => { Items.Clear(); LinksPersistInfo.Clear(); }); }
         public PopupMenu(IContainer container) : this() { container?.Add(this); }
+        public PopupMenu(BarManager manager) : this() { Manager = manager; }
         public BarManager Manager { get; set; }
         public string Name { get; set; } = "";
         /// <summary>The least width of the opened menu, in pixels.</summary>
@@ -567,23 +888,30 @@ namespace DevExpress.XtraBars
         public void EndInit() { }
         public List<BarItem> Items { get; } = new List<BarItem>();
         public LinksInfo LinksPersistInfo { get; } = new LinksInfo();
+        /// <summary>The links of the menu: the items added in code and by the designer, in that order.</summary>
+        public BarItemLinkCollection ItemLinks { get { itemLinks.Sync(Items.Concat(LinksPersistInfo.Select(p => p.Item)), LinksPersistInfo); return itemLinks; } }
         public event CancelEventHandler BeforePopup;
+        /// <summary>Raised when the menu opens, before its entries are built.</summary>
+        public event EventHandler Popup;
         public event EventHandler CloseUp;
         public void AddItem(BarItem item) => Items.Add(item);
         public void AddItems(BarItem[] items) => Items.AddRange(items);
+        /// <summary>Raises BeforePopup and Popup as the menu opens from a drop-down button; the links it shows (none if cancelled).</summary>
+        internal IEnumerable<BarItemLink> OpenLinks()
+        {
+            var c = new CancelEventArgs(); BeforePopup?.Invoke(this, c);
+            if (c.Cancel) return Enumerable.Empty<BarItemLink>();
+            Popup?.Invoke(this, EventArgs.Empty);
+            return ItemLinks;
+        }
+        internal void RaiseCloseUp() => CloseUp?.Invoke(this, EventArgs.Empty);
         public void ShowPopup(Point screenPoint)
         {
             var c = new CancelEventArgs(); BeforePopup?.Invoke(this, c);
             if (c.Cancel) return;
+            Popup?.Invoke(this, EventArgs.Empty);
             var menu = new ContextMenuStrip { MinimumSize = new Size(MinWidth, 0) };
-            foreach (var i in Items.Concat(LinksPersistInfo.Select(p => p.Item)).Distinct())
-            {
-                var mi = new ToolStripMenuItem(i.Caption, i.Glyph) { Enabled = i.Enabled, Visible = i.Visibility != BarItemVisibility.Never };
-                if (i.ItemAppearance.Normal.Options.UseFont && i.ItemAppearance.Normal.Font != null) mi.Font = i.ItemAppearance.Normal.Font;
-                var item = i;
-                mi.Click += (s, e) => item.PerformClick();
-                menu.Items.Add(mi);
-            }
+            MenuBuilder.Fill(menu.Items, ItemLinks);
             menu.Closed += (s, e) => CloseUp?.Invoke(this, EventArgs.Empty);
             openMenu = menu; Shown.Add(this);
             menu.Closed += (s, e) => { Shown.Remove(this); if (openMenu == menu) openMenu = null; };
@@ -593,5 +921,17 @@ namespace DevExpress.XtraBars
         /// <summary>The popup menus open now (BarManager.CloseMenus closes its own).</summary>
         internal static readonly List<PopupMenu> Shown = new List<PopupMenu>();
         public void HidePopup() { openMenu?.Close(); }
+    }
+}
+
+namespace DevExpress.XtraBars.ViewInfo
+{
+    /// <summary>The manager's highlighted and pressed links; Clear drops them and closes its open menus.</summary>
+    public class BarSelectionInfo
+    {
+        readonly BarManager manager;
+        internal BarSelectionInfo(BarManager manager) { this.manager = manager; }
+        public BarItemLink PressedLink => manager.PressedLink;
+        public void Clear() { manager.PressedLink = null; manager.CloseMenus(); }
     }
 }

@@ -10,7 +10,6 @@ using DevExpress.Utils;
 
 namespace DevExpress.XtraCharts
 {
-    public class Legend { public string Name { get; set; } }
 
     public abstract class Diagram : ISupportInitialize
     {
@@ -43,27 +42,33 @@ namespace DevExpress.XtraCharts
 
     public class StackedBarSeriesView : SeriesViewBase { }
 
-    public class Series : ISupportInitialize
+    public partial class Series : ISupportInitialize
     {
         public string Name { get; set; }
         public string LegendName { get; set; }
         public string ArgumentDataMember { get; set; }
         /// <summary>The value members, separated by semicolons.</summary>
-        public string ValueDataMembersSerializable { get; set; }
+        public string ValueDataMembersSerializable { get => string.Join(";", ValueDataMembers); set { ValueDataMembers.Clear(); ValueDataMembers.AddRange((value ?? "").Split(new[] { ';' }, StringSplitOptions.RemoveEmptyEntries)); } }
         public SeriesViewBase View { get; set; }
         public void BeginInit() { }
         public void EndInit() { }
 
         /// <summary>(argument, value) for each row of the data source, read by member name.</summary>
-        public List<KeyValuePair<object, double>> Points(object dataSource)
+        public List<KeyValuePair<object, double>> DataPoints(object dataSource)
         {
-            var member = (ValueDataMembersSerializable ?? "").Split(';')[0];
-            return ((dataSource as IEnumerable) ?? new object[0]).Cast<object>()
-                .Select(r => new KeyValuePair<object, double>(Read(r, ArgumentDataMember), Convert.ToDouble(Read(r, member) ?? 0)))
+            var member = ValueDataMembers.Count > 0 ? ValueDataMembers[0] : "";
+            return Rows(dataSource)
+                .Select(r => new KeyValuePair<object, double>(Read(r, ArgumentDataMember), ToDouble(Read(r, member))))
                 .ToList();
         }
+        internal static IEnumerable<object> Rows(object dataSource)
+        {
+            if (dataSource is IListSource ls) dataSource = ls.GetList();
+            return ((dataSource as IEnumerable) ?? new object[0]).Cast<object>();
+        }
+        internal static double ToDouble(object v) => v == null || v is DBNull ? 0 : Convert.ToDouble(v);
 
-        static object Read(object row, string member) =>
+        internal static object Read(object row, string member) =>
             string.IsNullOrEmpty(member) ? null : TypeDescriptor.GetProperties(row)[member]?.GetValue(row);
     }
 }

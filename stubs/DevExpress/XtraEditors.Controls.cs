@@ -21,6 +21,7 @@ namespace DevExpress.XtraEditors.Controls
     /// <summary>The image of an editor button and where it sits.</summary>
     public class EditorButtonImageOptions
     {
+        public DevExpress.Utils.DefaultBoolean AllowGlyphSkinning { get; set; }
         public Image Image { get; set; }
         public ImageLocation Location { get; set; }
         public ImageAlignToText ImageToTextAlignment { get; set; }
@@ -55,6 +56,8 @@ namespace DevExpress.XtraEditors.Controls
             Utils.ToolTipAnchor toolTipAnchor)
             : this(kind, caption, width, enabled, visible, isLeft, imageOptions?.Location ?? ImageLocation.Default, imageOptions?.Image,
                   shortcut, appearance, appearanceHovered, appearancePressed, appearanceDisabled, toolTip, tag, superTip, toolTipAnchor) { }
+        public EditorButton(ButtonPredefines kind, string caption, int width, bool enabled, bool visible, bool isLeft, EditorButtonImageOptions imageOptions)
+            : this(kind, caption, width, enabled, visible, isLeft, imageOptions?.Location ?? ImageLocation.Default, imageOptions?.Image) { }
         internal EditorButtonCollection Collection { get; set; }
         void Changed() => Collection?.RaiseChanged();
         public ButtonPredefines Kind { get => kind; set { kind = value; Changed(); } }
@@ -180,8 +183,9 @@ namespace DevExpress.XtraEditors.Controls
     public delegate void ItemCheckingEventHandler(object sender, ItemCheckingEventArgs e);
 
     /// <summary>Items of a combo box editor.</summary>
-    public class ComboBoxItemCollection : CollectionBase
+    public class ComboBoxItemCollection : CollectionBase, System.Collections.Generic.IEnumerable<object>
     {
+        System.Collections.Generic.IEnumerator<object> System.Collections.Generic.IEnumerable<object>.GetEnumerator() { foreach (var i in List) yield return i; }
         public object this[int index] { get => List[index]; set => List[index] = value; }
         public int Add(object item) => List.Add(item);
         public void AddRange(object[] items) { foreach (var i in items) List.Add(i); }
@@ -214,6 +218,7 @@ namespace DevExpress.XtraEditors.Controls
         public CheckedListBoxItem(object value, string description) : base(value) { Description = description; }
         public CheckedListBoxItem(object value, string description, CheckState checkState) : this(value, description) { state = checkState; }
         public CheckedListBoxItem(object value, CheckState checkState) : base(value) { state = checkState; }
+        public CheckedListBoxItem(object value, string description, object tag) : this(value, description) { Tag = tag; }
         public CheckedListBoxItem(object value, string description, CheckState checkState, bool enabled) : this(value, description, checkState) { Enabled = enabled; }
         internal Action<CheckedListBoxItem> StateChanged;
         public string Description { get; set; }
@@ -279,4 +284,11 @@ namespace DevExpress.XtraEditors.Controls
             DateTimeChanged?.Invoke(this, EventArgs.Empty);
         }
     }
+}
+
+namespace DevExpress.XtraEditors.Controls
+{
+    public enum SearchMode { Default = 0, OnlyInPopup, AutoComplete, AutoFilter, AutoSearch }
+    /// <summary>The image a picture editor shows until its own image is loaded.</summary>
+    public class PictureInitialImageOptions { public System.Drawing.Image Image { get; set; } }
 }

@@ -40,7 +40,7 @@ namespace DevExpress.XtraEditors
         protected override Control CreatePopupControl()
         {
             var rows = Properties.Rows();
-            var lv = new ListView { View = View.Details, FullRowSelect = true, HideSelection = false, MultiSelect = false, Width = Math.Max(Width, 120),
+            var lv = new ListView { View = View.Details, FullRowSelect = true, HideSelection = false, MultiSelect = false, Width = Math.Max(Properties.PopupWidth > 0 ? Properties.PopupWidth : Width, 120),
                 HeaderStyle = Properties.ShowHeader ? ColumnHeaderStyle.Nonclickable : ColumnHeaderStyle.None, GridLines = Properties.ShowLines };
             var cols = Properties.Columns.Count > 0 ? Properties.Columns.Cast<LookUpColumnInfo>().Where(c => c.Visible).ToList()
                 : new List<LookUpColumnInfo> { new LookUpColumnInfo(Properties.DisplayMember, Properties.DisplayMember) };
@@ -88,6 +88,13 @@ namespace DevExpress.XtraEditors.Repository
 {
     public class RepositoryItemLookUpEdit : RepositoryItemPopupBase
     {
+        /// <summary>Width of the drop-down list (0: the editor's width).</summary>
+        public int PopupWidth { get; set; }
+        public bool PopupSizeable { get; set; } = true;
+        public DevExpress.XtraEditors.Controls.SearchMode SearchMode { get; set; }
+        public bool UseReadOnlyAppearance { get; set; } = true;
+        /// <summary>Settings take effect at once, so there is nothing left to initialise.</summary>
+        public void ForceInitialize() => OnPropertiesChanged();
         object dataSource; string displayMember = "", valueMember = "";
         public RepositoryItemLookUpEdit() { }
         public override string EditorTypeName => "LookUpEdit";

@@ -16,6 +16,7 @@ namespace DevExpress.XtraEditors.Repository
 {
     public class RepositoryItemPictureEdit : RepositoryItem
     {
+        public DevExpress.XtraEditors.Controls.PictureInitialImageOptions InitialImageOptions { get; } = new DevExpress.XtraEditors.Controls.PictureInitialImageOptions();
         PictureSizeMode sizeMode;
         public override string EditorTypeName => "PictureEdit";
         public PictureSizeMode SizeMode { get => sizeMode; set { sizeMode = value; OnPropertiesChanged(); } }

@@ -8,6 +8,8 @@ namespace DevExpress.XtraEditors.Repository
 {
     public class RepositoryItemProgressBar : RepositoryItem
     {
+        /// <summary>Whether the bar's text is the percent done (else the position).</summary>
+        public bool PercentView { get; set; } = true;
         int minimum, maximum = 100;
         public override string EditorTypeName => "ProgressBarControl";
         public int Minimum { get => minimum; set { minimum = value; OnPropertiesChanged(); } }

@@ -42,6 +42,14 @@ namespace DevExpress.XtraEditors.Repository
         public event ConvertEditValueEventHandler FormatEditValue;
         public event ConvertEditValueEventHandler ParseEditValue;
         internal void RaiseEditValueChanged(object sender, EventArgs e) => EditValueChanged?.Invoke(sender, e);
+        /// <summary>Raised when a key goes down in an editor that uses these settings.</summary>
+        public event KeyEventHandler KeyDown;
+        internal void RaiseKeyDown(object sender, KeyEventArgs e) => KeyDown?.Invoke(sender, e);
+        /// <summary>Raised when a key is released in, or the mouse leaves, an editor that uses these settings.</summary>
+        public event KeyEventHandler KeyUp;
+        public event EventHandler MouseLeave;
+        internal void RaiseKeyUp(object sender, KeyEventArgs e) => KeyUp?.Invoke(sender, e);
+        internal void RaiseMouseLeave(object sender, EventArgs e) => MouseLeave?.Invoke(sender, e);
         internal void RaiseEditValueChanging(object sender, ChangingEventArgs e) => EditValueChanging?.Invoke(sender, e);
         internal bool RaiseFormatEditValue(ConvertEditValueEventArgs e) { FormatEditValue?.Invoke(OwnerEdit ?? (object)this, e); return e.Handled; }
         internal bool RaiseParseEditValue(ConvertEditValueEventArgs e) { ParseEditValue?.Invoke(OwnerEdit ?? (object)this, e); return e.Handled; }
@@ -82,8 +90,16 @@ namespace DevExpress.XtraEditors.Repository
 
     public class RepositoryItemTextEdit : RepositoryItem
     {
+        MaskSettingsCollection maskSettings;
+        /// <summary>Named mask settings; "mask" sets the edit mask (a numeric one, like N00, makes the mask numeric).</summary>
+        public MaskSettingsCollection MaskSettings => maskSettings ?? (maskSettings = new MaskSettingsCollection { Changed = (n, v) => { if (n == "mask") { Mask.EditMask = System.Convert.ToString(v); if (System.Text.RegularExpressions.Regex.IsMatch(Mask.EditMask, @"^[NnCcPpFfDd]\d*$")) Mask.MaskType = MaskType.Numeric; } } });
         int maxLength; CharacterCasing casing; char passwordChar; bool systemPassword;
         public RepositoryItemTextEdit() { Mask = new MaskProperties(this); }
+        /// <summary>Raised when the wheel turns over an editor that uses these settings (AllowMouseWheel kept as set:
+        /// a text editor's value does not change with the wheel).</summary>
+        public event System.Windows.Forms.MouseEventHandler MouseWheel;
+        internal void RaiseTextMouseWheel(object sender, System.Windows.Forms.MouseEventArgs e) => MouseWheel?.Invoke(sender, e);
+        public bool AllowMouseWheel { get; set; } = true;
         public override string EditorTypeName => "TextEdit";
         public MaskProperties Mask { get; }
         public DefaultBoolean AllowNullInput { get; set; }
@@ -174,6 +190,7 @@ namespace DevExpress.XtraEditors.Repository
 
     public class RepositoryItemComboBox : RepositoryItemPopupBase
     {
+        public bool AllowMouseWheel { get; set; } = true;
         public RepositoryItemComboBox() { }
         public override string EditorTypeName => "ComboBoxEdit";
         public ComboBoxItemCollection Items { get; } = new ComboBoxItemCollection();
@@ -191,11 +208,12 @@ namespace DevExpress.XtraEditors.Repository
         }
     }
 
-    public enum CalendarView { Default = 0, Classic, Vista, TouchUI, Fluent }
+    public enum CalendarView { Default = 0, Classic, Vista, TouchUI, Fluent, ClassicNew }
     public enum VistaCalendarViewStyle { Default = 0, MonthView = 1, YearView = 2, YearsGroupView = 4, CenturyView = 8 }
 
     public class RepositoryItemDateEdit : RepositoryItemPopupBase
     {
+        public DefaultBoolean CalendarTimeEditing { get; set; }
         public RepositoryItemDateEdit()
         {
             CalendarTimeProperties = new RepositoryItemTimeEdit();
@@ -337,6 +355,8 @@ namespace DevExpress.XtraEditors.Repository
     {
         public RepositoryItem this[int index] => (RepositoryItem)List[index];
         public int Add(RepositoryItem item) => List.Add(item);
+        /// <summary>Adds a new item of the editor named ("ImageComboBoxEdit" ...) and returns it.</summary>
+        public RepositoryItem Add(string editorName) { var i = RepositoryItemCollectionFactory.Create(editorName); if (i != null) List.Add(i); return i; }
         public void AddRange(RepositoryItem[] items) { foreach (var i in items) List.Add(i); }
         public bool Contains(RepositoryItem item) => List.Contains(item);
         public void Remove(RepositoryItem item) => List.Remove(item);
@@ -349,7 +369,8 @@ namespace DevExpress.XtraEditors.Repository
     public class MaskSettingsCollection
     {
         readonly System.Collections.Generic.Dictionary<string, object> values = new System.Collections.Generic.Dictionary<string, object>();
-        public void Set(string name, object value) => values[name] = value;
+        internal System.Action<string, object> Changed;
+        public void Set(string name, object value) { values[name] = value; Changed?.Invoke(name, value); }
         public object Get(string name) => values.TryGetValue(name, out var v) ? v : null;
     }
 }

@@ -16,12 +16,14 @@ using ItemCheckEventHandler = DevExpress.XtraEditors.Controls.ItemCheckEventHand
 namespace DevExpress.XtraEditors
 {
     public enum ImageLocation { Default = 0, TopCenter, TopLeft, TopRight, MiddleCenter, MiddleLeft, MiddleRight, BottomCenter, BottomLeft, BottomRight, BeforeText, AfterText }
-    public enum ImageAlignToText { None = 0, LeftTop, LeftCenter, LeftBottom, RightTop, RightCenter, RightBottom, TopLeft, TopCenter, TopRight, BottomLeft, BottomCenter, BottomRight }
+    public enum ImageAlignToText { None = 0, LeftTop, LeftCenter, LeftBottom, RightTop, RightCenter, RightBottom, TopLeft, TopCenter, TopRight, BottomLeft, BottomCenter, BottomRight, MiddleRight }
     public enum LabelAutoSizeMode { Default = 0, None, Horizontal, Vertical }
 
     /// <summary>Base of the suite's controls.</summary>
     public class BaseControl : Control, ISupportInitialize
     {
+        public DevExpress.Utils.ToolTipIconType ToolTipIconType { get; set; }
+        public string ToolTipTitle { get; set; } = "";
         void ISupportInitialize.BeginInit() => SuspendLayout(); void ISupportInitialize.EndInit() => ResumeLayout();
         public BaseControl()
         {
@@ -47,6 +49,8 @@ namespace DevExpress.XtraEditors
     /// <summary>Base of all editors: holds an EditValue, raises EditValueChanging (cancellable) and EditValueChanged.</summary>
     public class BaseEdit : BaseControl
     {
+        /// <summary>The size that fits the editor's text (and, for check boxes, the glyph).</summary>
+        public virtual Size CalcBestSize() { var t = TextRenderer.MeasureText(string.IsNullOrEmpty(Text) ? DisplayText ?? "" : Text, Font); return new Size(t.Width + (EditorTypeName == "CheckEdit" ? 22 : 8), Math.Max(Height, t.Height + 4)); }
         object editValue;
         RepositoryItem properties;
         internal bool settingValue;
@@ -70,6 +74,8 @@ namespace DevExpress.XtraEditors
         public event ConvertEditValueEventHandler ParseEditValue { add => properties.ParseEditValue += value; remove => properties.ParseEditValue -= value; }
         public event CustomDisplayTextEventHandler CustomDisplayText { add => properties.CustomDisplayText += value; remove => properties.CustomDisplayText -= value; }
         public bool IsModified { get; set; }
+        /// <summary>The value held before the last change.</summary>
+        public object OldEditValue { get; private set; }
         public virtual bool ReadOnly { get => properties.ReadOnly; set => properties.ReadOnly = value; }
         public string ErrorText { get; set; }
         public bool InplaceType => false;
@@ -86,6 +92,7 @@ namespace DevExpress.XtraEditors
                 var ch = new ChangingEventArgs(editValue, value);
                 OnEditValueChanging(ch);
                 if (ch.Cancel) { UpdateDisplay(); return; }
+                OldEditValue = editValue;
                 editValue = ch.NewValue;
                 IsModified = true;
                 UpdateDisplay();
@@ -123,6 +130,10 @@ namespace DevExpress.XtraEditors
         public virtual ViewInfo.BaseEditViewInfo GetViewInfo() => new ViewInfo.BaseEditViewInfo(this);
         public virtual void SelectAll() { }
         public void SendKey(Keys key) => OnKeyDown(new KeyEventArgs(key));
+        protected override void OnKeyDown(KeyEventArgs e) { base.OnKeyDown(e); properties.RaiseKeyDown(this, e); }
+        protected override void OnKeyUp(KeyEventArgs e) { base.OnKeyUp(e); properties.RaiseKeyUp(this, e); }
+        protected override void OnMouseLeave(EventArgs e) { base.OnMouseLeave(e); properties.RaiseMouseLeave(this, e); }
+        protected override void OnMouseWheel(MouseEventArgs e) { base.OnMouseWheel(e); (properties as Repository.RepositoryItemTextEdit)?.RaiseTextMouseWheel(this, e); }
         protected override void OnPaint(PaintEventArgs e)
         {
             base.OnPaint(e);
@@ -633,6 +644,10 @@ namespace DevExpress.XtraEditors
     /// <summary>A text label built on the WinForms Label; its Appearance drives font, colours and alignment.</summary>
     public class LabelControl : Label
     {
+        public ImageAlignToText ImageAlignToText { get; set; }
+        /// <summary>The tip shown when the mouse rests on the label.</summary>
+        public string ToolTip { get => tip?.GetToolTip(this) ?? ""; set { if (tip == null) tip = new System.Windows.Forms.ToolTip(); tip.SetToolTip(this, value); } }
+        System.Windows.Forms.ToolTip tip;
         LabelAutoSizeMode autoSizeMode;
         public LabelControl()
         {
@@ -709,6 +724,9 @@ namespace DevExpress.XtraEditors
     /// <summary>A push button built on the WinForms Button.</summary>
     public class SimpleButton : Button, ISupportInitialize
     {
+        /// <summary>Where the image sits across the button.</summary>
+        public HorzAlignment ImageAlignment { get => imageAlignment; set { imageAlignment = value; ImageAlign = value == HorzAlignment.Near ? ContentAlignment.MiddleLeft : value == HorzAlignment.Far ? ContentAlignment.MiddleRight : ContentAlignment.MiddleCenter; } }
+        HorzAlignment imageAlignment;
         void ISupportInitialize.BeginInit() => SuspendLayout(); void ISupportInitialize.EndInit() => ResumeLayout();
         public SimpleButton()
         {
@@ -763,6 +781,7 @@ namespace DevExpress.XtraEditors
     /// <summary>A panel built on the WinForms Panel.</summary>
     public class PanelControl : Panel, ISupportInitialize
     {
+        public bool FireScrollEventOnMouseWheel { get; set; }
         void ISupportInitialize.BeginInit() => SuspendLayout(); void ISupportInitialize.EndInit() => ResumeLayout();
         public PanelControl() { Appearance.Changed += (s, e) => { if (Appearance.Options.UseBackColor) BackColor = Appearance.BackColor; if (Appearance.Options.UseForeColor) ForeColor = Appearance.ForeColor; }; }
         public AppearanceObject Appearance { get; } = new AppearanceObject();
@@ -783,7 +802,36 @@ namespace DevExpress.XtraEditors
         public AppearanceObject AppearanceCaption { get; } = new AppearanceObject();
         public bool ShowCaption { get; set; } = true;
         public LookAndFeel.UserLookAndFeel LookAndFeel { get; } = new LookAndFeel.UserLookAndFeel(null);
+        /// <summary>While it has handlers they paint the caption strip at the top of the group.</summary>
+        public event GroupCaptionCustomDrawEventHandler CustomDrawCaption;
+        protected override void OnPaint(PaintEventArgs e)
+        {
+            base.OnPaint(e);
+            if (CustomDrawCaption == null || !ShowCaption) return;
+            var bounds = new Rectangle(0, 0, Width, Math.Max(Font.Height + 6, 20));
+            var info = new DevExpress.Utils.Drawing.GroupObjectInfoArgs { Caption = Text, AppearanceCaption = AppearanceCaption, Bounds = ClientRectangle, CaptionBounds = bounds };
+            if (!AppearanceCaption.Options.UseFont) AppearanceCaption.Font = Font;
+            using (var cache = new DevExpress.Utils.Drawing.GraphicsCache(e))
+            {
+                var a = new GroupCaptionCustomDrawEventArgs(cache, info);
+                CustomDrawCaption(this, a);
+                if (!a.Handled) TextRenderer.DrawText(e.Graphics, Text, Font, bounds, ForeColor, TextFormatFlags.VerticalCenter | TextFormatFlags.Left);
+            }
+        }
     }
+
+    /// <summary>Paints a group's caption: CaptionBounds, Graphics, Cache and Info (caption text and appearance).</summary>
+    public class GroupCaptionCustomDrawEventArgs : EventArgs
+    {
+        public GroupCaptionCustomDrawEventArgs(DevExpress.Utils.Drawing.GraphicsCache cache, DevExpress.Utils.Drawing.GroupObjectInfoArgs info) { Cache = cache; Info = info; }
+        public DevExpress.Utils.Drawing.GraphicsCache Cache { get; }
+        public Graphics Graphics => Cache.Graphics;
+        public DevExpress.Utils.Drawing.GroupObjectInfoArgs Info { get; }
+        public Rectangle CaptionBounds => Info.CaptionBounds;
+        public Rectangle Bounds => Info.Bounds;
+        public bool Handled { get; set; }
+    }
+    public delegate void GroupCaptionCustomDrawEventHandler(object sender, GroupCaptionCustomDrawEventArgs e);
 
     /// <summary>A form of the suite; a WinForms Form.</summary>
     public class XtraForm : Form
@@ -810,6 +858,7 @@ namespace DevExpress.XtraEditors
     /// <summary>Message boxes; shown by the WinForms MessageBox.</summary>
     public static class XtraMessageBox
     {
+        public static DialogResult Show(XtraMessageBoxArgs args) => args.Show();
         public static DialogResult Show(string text) => MessageBox.Show(text);
         public static DialogResult Show(string text, string caption) => MessageBox.Show(text, caption);
         public static DialogResult Show(string text, string caption, MessageBoxButtons buttons) => MessageBox.Show(text, caption, buttons);
@@ -825,6 +874,10 @@ namespace DevExpress.XtraEditors
     /// <summary>A list box built on the WinForms ListBox.</summary>
     public class ListBoxControl : ListBox, ISupportInitialize
     {
+        public IStyleController StyleController { get; set; }
+        /// <summary>Ascending or Descending sorts the items by their text.</summary>
+        public SortOrder SortOrder { get => sortOrder; set { sortOrder = value; Sorted = value == SortOrder.Ascending; if (value == SortOrder.Descending) { DoSort(); var a = new object[Items.Count]; Items.CopyTo(a, 0); Array.Reverse(a); Items.Clear(); Items.AddRange(a); } } }
+        SortOrder sortOrder;
         void ISupportInitialize.BeginInit() => SuspendLayout(); void ISupportInitialize.EndInit() => ResumeLayout();
         public AppearanceObject Appearance { get; } = new AppearanceObject();
         public LookAndFeel.UserLookAndFeel LookAndFeel { get; } = new LookAndFeel.UserLookAndFeel(null);
@@ -847,8 +900,12 @@ namespace DevExpress.XtraEditors
 
     /// <summary>A checked list box: its Items hold CheckedListBoxItem objects shown on a WinForms CheckedListBox.
     /// A user check raises ItemCheck with the new state.</summary>
-    public class CheckedListBoxControl : BaseControl
+    public class CheckedListBoxControl : BaseCheckedListBoxControl
     {
+        /// <summary>Indices of the checked items.</summary>
+        public System.Collections.Generic.List<int> CheckedIndices { get { var l = new System.Collections.Generic.List<int>(); for (int i = 0; i < Items.Count; i++) if (Items[i].CheckState == CheckState.Checked) l.Add(i); return l; } }
+        /// <summary>Width of each column when MultiColumn is set (0: the list's own width).</summary>
+        public int ColumnWidth { get => box.ColumnWidth; set => box.ColumnWidth = Math.Max(0, value); }
         readonly CheckedListBox box;
         bool syncing;
         public CheckedListBoxControl()
@@ -923,7 +980,7 @@ namespace DevExpress.XtraEditors
         protected virtual void OnItemCheck(ItemCheckEventArgs e) => ItemCheck?.Invoke(this, e);
         protected virtual void OnSelectedIndexChanged(EventArgs e) => SelectedIndexChanged?.Invoke(this, e);
         public CheckState GetItemCheckState(int index) => Items[index].CheckState;
-        public bool GetItemChecked(int index) => Items[index].CheckState == CheckState.Checked;
+        public override bool GetItemChecked(int index) => Items[index].CheckState == CheckState.Checked;
         public void SetItemChecked(int index, bool value) => Items[index].CheckState = value ? CheckState.Checked : CheckState.Unchecked;
         public void SetItemCheckState(int index, CheckState value) => Items[index].CheckState = value;
         public void CheckAll() { foreach (CheckedListBoxItem i in Items) i.CheckState = CheckState.Checked; }
@@ -953,39 +1010,16 @@ namespace DevExpress.XtraEditors
         internal bool Syncing { get => syncing; set => syncing = value; }
     }
 
-    /// <summary>Items of a CheckedListBoxControl; plain values are wrapped in CheckedListBoxItem.</summary>
-    public class CheckedListBoxItemCollection : System.Collections.IEnumerable
+    /// <summary>Base of the checked list boxes.</summary>
+    public abstract class BaseCheckedListBoxControl : BaseControl
     {
-        readonly CheckedListBoxControl owner;
-        readonly System.Collections.Generic.List<CheckedListBoxItem> list = new System.Collections.Generic.List<CheckedListBoxItem>();
-        internal CheckedListBoxItemCollection(CheckedListBoxControl owner) { this.owner = owner; }
-        public int Count => list.Count;
-        public CheckedListBoxItem this[int index] => list[index];
-        static CheckedListBoxItem Wrap(object value) => value as CheckedListBoxItem ?? new CheckedListBoxItem(value);
-        public int Add(object value) => Insert2(list.Count, Wrap(value));
-        public int Add(object value, bool isChecked) { var i = Wrap(value); i.CheckState = isChecked ? CheckState.Checked : CheckState.Unchecked; return Insert2(list.Count, i); }
-        public int Add(object value, CheckState state) { var i = Wrap(value); i.CheckState = state; return Insert2(list.Count, i); }
-        public int Add(object value, string description) => Insert2(list.Count, new CheckedListBoxItem(value, description));
-        public void AddRange(CheckedListBoxItem[] items) { foreach (var i in items) Add(i); }
-        public void Insert(int index, object value) => Insert2(index, Wrap(value));
-        int Insert2(int index, CheckedListBoxItem item)
-        {
-            item.StateChanged = owner.ItemStateChanged;
-            list.Insert(index, item);
-            owner.Syncing = true;
-            try { owner.Box.Items.Insert(index, item); owner.Box.SetItemCheckState(index, item.CheckState); } finally { owner.Syncing = false; }
-            return index;
-        }
-        public void RemoveAt(int index) { list.RemoveAt(index); owner.Box.Items.RemoveAt(index); }
-        public void Remove(object value) { int i = IndexOf(value); if (i >= 0) RemoveAt(i); }
-        public void Clear() { list.Clear(); owner.Box.Items.Clear(); }
-        public int IndexOf(object value)
-        {
-            for (int i = 0; i < list.Count; i++) if (ReferenceEquals(list[i], value) || Equals(list[i].Value, value)) return i;
-            return -1;
-        }
-        public bool Contains(object value) => IndexOf(value) >= 0;
-        public System.Collections.IEnumerator GetEnumerator() => list.GetEnumerator();
+        public abstract bool GetItemChecked(int index);
+    }
+
+    /// <summary>Items of a CheckedListBoxControl (the collection of DevExpress.XtraEditors.Controls).</summary>
+    public class CheckedListBoxItemCollection : DevExpress.XtraEditors.Controls.CheckedListBoxItemCollection
+    {
+        internal CheckedListBoxItemCollection(CheckedListBoxControl owner) : base(owner) { }
     }
 
     public class ListBoxDrawItemEventArgs : EventArgs
@@ -1014,6 +1048,8 @@ namespace DevExpress.XtraEditors
     /// <summary>Asks for one line of text in a small dialog; null when it is cancelled.</summary>
     public static class XtraInputBox
     {
+        /// <summary>Shows a dialog with the args' editor; the edited value on OK, else null.</summary>
+        public static object Show(XtraInputBoxArgs args) => XtraInputBoxShow.Show(args);
         public static string Show(string prompt, string title, string defaultResponse)
         {
             using (var f = new Form { Text = title, FormBorderStyle = FormBorderStyle.FixedDialog, StartPosition = FormStartPosition.CenterParent, MinimizeBox = false, MaximizeBox = false, ShowInTaskbar = false, ClientSize = new Size(360, 110) })

@@ -33,6 +33,15 @@ namespace DevExpress.XtraGrid.Views.Grid
         public event CustomMasterRowEventHandler MasterRowExpanded;
         public event CustomMasterRowEventHandler MasterRowCollapsed;
         public event MasterRowGetRelationNameEventHandler MasterRowGetRelationDisplayCaption;
+        public event MasterRowCanExpandEventHandler MasterRowExpanding;
+        public event MasterRowCanExpandEventHandler MasterRowCollapsing;
+        public event MasterRowGetChildListEventHandler MasterRowGetChildList;
+        bool AllowMasterRow(MasterRowCanExpandEventHandler h, int rowHandle, int relationIndex)
+        {
+            var a = new MasterRowCanExpandEventArgs(rowHandle, relationIndex);
+            h?.Invoke(this, a);
+            return a.Allow;
+        }
         /// <summary>For a detail view: the relation whose rows it shows.</summary>
         public string LevelName { get; internal set; } = "";
 
@@ -58,6 +67,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             var key = Tuple.Create(rowHandle, relationIndex);
             if (!expand)
             {
+                if (!detailViews.ContainsKey(key) || !AllowMasterRow(MasterRowCollapsing, rowHandle, relationIndex)) return;
                 if (!detailViews.Remove(key)) return;
                 detailWindow?.Close();
                 MasterRowCollapsed?.Invoke(this, new CustomMasterRowEventArgs(rowHandle, relationIndex));
@@ -65,19 +75,23 @@ namespace DevExpress.XtraGrid.Views.Grid
             }
             DataRelation rel = Relation(rowHandle, relationIndex);
             if (rel == null || detailViews.ContainsKey(key)) return;
+            if (!AllowMasterRow(MasterRowExpanding, rowHandle, relationIndex)) return;
             foreach (var k in detailViews.Keys.ToList()) SetMasterRowExpanded(k.Item1, k.Item2, false);
             DataTable rows = rel.ChildTable.Clone();
             foreach (DataRow r in GetDataRow(rowHandle).GetChildRows(rel)) rows.ImportRow(r);
+            var childList = new MasterRowGetChildListEventArgs(rowHandle, relationIndex, rows.DefaultView);
+            MasterRowGetChildList?.Invoke(this, childList);
             var level = GridControl?.LevelTree.Nodes.FirstOrDefault(n => n.RelationName == rel.RelationName);
             var view = level?.LevelTemplate as GridView ?? new GridView();
             var grid = new GridControl { Dock = DockStyle.Fill };
             grid.MainView = view;
-            grid.DataSource = rows;
+            grid.DataSource = childList.ChildList is DataView dv && dv.Table == rows ? (object)rows : childList.ChildList;
             detailWindow = new Form { Text = rel.RelationName, FormBorderStyle = FormBorderStyle.SizableToolWindow, ShowInTaskbar = false, StartPosition = FormStartPosition.Manual, Size = new Size(Math.Max(300, GridControl?.Width ?? 300), 200) };
             if (GridControl != null) detailWindow.Location = GridControl.PointToScreen(new Point(0, GridControl.Height));
             detailWindow.Controls.Add(grid);
             detailWindow.FormClosed += (s, e) => { if (detailViews.Remove(key)) MasterRowCollapsed?.Invoke(this, new CustomMasterRowEventArgs(rowHandle, relationIndex)); };
             view.LevelName = rel.RelationName;
+            view.ParentView = this;
             detailViews[key] = view;
             var caption = new MasterRowGetRelationNameEventArgs(rowHandle, relationIndex, rel.RelationName);
             MasterRowGetRelationDisplayCaption?.Invoke(this, caption);

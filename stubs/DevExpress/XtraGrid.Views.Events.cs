@@ -70,6 +70,10 @@ namespace DevExpress.XtraGrid.Views.Grid
         public bool AutoFocusNewRow { get; set; }
         public bool AutoMoveRowFocus { get; set; } = true;
         public bool EnterMoveNextColumn { get; set; }
+        /// <summary>Whether Tab moves the focus from cell to cell (else out of the grid).</summary>
+        public bool UseTabKey { get => useTab; set { useTab = value; View?.ApplyTabKey(); } }
+        bool useTab = true;
+        internal Grid.GridView View;
     }
 
     /// <summary>What the row indicator cell shows: the row's number as text, and an image.</summary>

@@ -23,7 +23,7 @@ using DevExpress.XtraGrid.Views.Grid.ViewInfo;
 namespace DevExpress.XtraGrid.Views.Base
 {
     /// <summary>A view of a grid's data.</summary>
-    public class BaseView : Component, ISupportInitialize
+    public partial class BaseView : Component, ISupportInitialize
     {
         public GridControl GridControl { get; set; }
         public string Name { get; set; } = "";
@@ -83,7 +83,7 @@ namespace DevExpress.XtraGrid.Views.Base
     }
 
     /// <summary>A view with columns and rows. Keeps the list-source indices of the shown rows in order.</summary>
-    public class ColumnView : BaseView
+    public partial class ColumnView : BaseView
     {
         internal readonly List<int> rows = new List<int>();
         internal IList list = new ArrayList();
@@ -154,6 +154,7 @@ namespace DevExpress.XtraGrid.Views.Base
             ReadList();
             if (Columns.Count == 0 && OptionsBehavior.AutoPopulateColumns) PopulateColumns();
             Rebuild(true);
+            RaiseRowsLoaded();
             RaiseDataSourceChanged();
             if (DataSource is VirtualServerModeSource) RaiseAsyncCompleted();
         }
@@ -220,7 +221,7 @@ namespace DevExpress.XtraGrid.Views.Base
             EndUpdate();
         }
         public void PopulateColumns(object dataSource) => PopulateColumns();
-        public override void RefreshData() { ReadList(); Rebuild(false); }
+        public override void RefreshData() { ReadList(); Rebuild(false); RaiseRowsLoaded(); }
         public void RefreshRow(int rowHandle) => GridControl?.Grid.InvalidateRow(rowHandle >= 0 && rowHandle < RowCount ? rowHandle : 0);
         public void InvalidateRow(int rowHandle) => RefreshRow(rowHandle);
         public override void BeginUpdate() { lockCount++; }
@@ -432,8 +433,10 @@ namespace DevExpress.XtraGrid.Views.Base
         {
             if (!IsValidRowHandle(rowHandle)) return;
             object item = list[rows[rowHandle]];
+            if (!RaiseRowDeleting(rowHandle, item)) return;
             if (item is DataRowView drv) drv.Row.Delete(); else if (!list.IsFixedSize) list.RemoveAt(rows[rowHandle]);
             RefreshData();
+            RaiseRowDeleted(rowHandle, item);
         }
         public void DeleteSelectedRows() { foreach (var h in GetSelectedRows().OrderByDescending(x => x)) DeleteRow(h); }
         public void AddNewRow()
@@ -463,7 +466,8 @@ namespace DevExpress.XtraGrid.Views.Base
         GridColumn focusedColumn;
         public GridColumn FocusedColumn
         {
-            get => focusedColumn;
+            // as in the suite, the first visible column has the focus until another is focused
+            get => focusedColumn ?? VisibleColumns.FirstOrDefault();
             set { if (focusedColumn == value) return; var old = focusedColumn; focusedColumn = value; FocusedColumnChanged?.Invoke(this, new FocusedColumnChangedEventArgs(old, value)); }
         }
         public bool IsMultiSelect => OptionsSelection.MultiSelect;
@@ -650,6 +654,7 @@ namespace DevExpress.XtraGrid.Views.Base
                 Columns.Cast<GridColumn>().Select(c => new XElement("Column",
                     new XAttribute("Name", c.Name ?? ""), new XAttribute("FieldName", c.FieldName), new XAttribute("VisibleIndex", c.VisibleIndex),
                     new XAttribute("Width", c.Width), new XAttribute("SortOrder", (int)c.SortOrder), new XAttribute("SortIndex", c.SortIndex))));
+            x.SetAttributeValue("LayoutVersion", CurrentLayoutVersion);
             x.Save(xmlFile);
         }
         /// <summary>Applies a layout written by SaveLayoutToXml to the columns that have the same field.</summary>
@@ -673,6 +678,7 @@ namespace DevExpress.XtraGrid.Views.Base
             }
             finally { EndUpdate(); }
             Rebuild(false);
+            RaiseLayoutUpgrade((string)x.Attribute("LayoutVersion") ?? "");
         }
         internal bool IsFindPanelVisibleCore { get; set; }
         internal void ExportToText(string path, string sep)
@@ -729,6 +735,8 @@ namespace DevExpress.XtraGrid.Views.Base
 
     public class ColumnViewOptionsBehavior
     {
+        public DefaultBoolean AllowGroupExpandAnimation { get; set; }
+        public bool KeepGroupExpandedOnSorting { get; set; } = true;
         public Grid.GridEditingMode EditingMode { get; set; }
         public bool Editable { get; set; } = true;
         public bool ReadOnly { get; set; }
@@ -761,6 +769,11 @@ namespace DevExpress.XtraGrid.Views.Base
 
     public class GridOptionsDetail
     {
+        public bool AllowZoomDetail { get; set; } = true;
+        public Grid.DetailMode DetailMode { get; set; }
+        public bool SmartDetailHeight { get; set; }
+        public Grid.DetailExpandButtonMode SmartDetailExpandButtonMode { get; set; }
+        public bool EnableDetailToolTip { get; set; }
         public bool EnableMasterViewMode { get; set; } = true;
         public bool ShowDetailTabs { get; set; } = true;
     }
@@ -924,9 +937,12 @@ namespace DevExpress.XtraGrid.Views.Grid
     public delegate void InitNewRowEventHandler(object sender, InitNewRowEventArgs e);
 
     public enum DrawFocusRectStyle { None = 0, CellFocus, RowFocus, RowFullFocus }
-    public enum EditFormModifiedAction { Default = 0, Save, Cancel, Nothing }
+    public enum EditFormModifiedAction { Default = 0, Save, Cancel, Nothing, Show }
+    public enum DetailMode { Default = 0, Classic, Embedded, Inline }
+    public enum DetailExpandButtonMode { Default = 0, AlwaysEnabled, CheckDefaultDetail, CheckAllDetails }
+    public enum GridBestFitMode { Default = 0, Fast, Full }
     /// <summary>Settings of the edit form; the grid edits its rows in place, so only the action on a modified row is kept.</summary>
-    public class GridOptionsEditForm { public EditFormModifiedAction ActionOnModifiedRowChange { get; set; } }
+    public class GridOptionsEditForm { public EditFormModifiedAction ActionOnModifiedRowChange { get; set; } public int PopupEditFormWidth { get; set; } = 500; }
     public enum NewItemRowPosition { None = 0, Top, Bottom }
     public enum GridMultiSelectMode { RowSelect = 0, CellSelect, CheckBoxRowSelect }
     public enum GridMenuType { User = 0, Summary, Column, Group, Row }
@@ -934,6 +950,11 @@ namespace DevExpress.XtraGrid.Views.Grid
 
     public class GridOptionsFilter
     {
+        public bool AllowColumnMRUFilterList { get; set; } = true;
+        public bool AllowFilterIncrementalSearch { get; set; } = true;
+        public bool AllowMRUFilterList { get; set; } = true;
+        public DefaultBoolean AllowMultiSelectInCheckedFilterPopup { get; set; }
+        public bool FilterEditorUseMenuForOperandsAndOperators { get; set; } = true;
         public DefaultBoolean AllowAutoFilterConditionChange { get; set; }
         public bool AllowFilterEditor { get; set; } = true;
     }
@@ -946,6 +967,9 @@ namespace DevExpress.XtraGrid.Views.Grid
 
     public class OptionsLayoutGrid
     {
+        public bool StoreAppearance { get; set; }
+        /// <summary>The version written with a saved layout; restoring a layout of another version raises LayoutUpgrade.</summary>
+        public string LayoutVersion { get; set; } = "";
         public OptionsColumnLayout Columns { get; } = new OptionsColumnLayout();
     }
 
@@ -956,6 +980,11 @@ namespace DevExpress.XtraGrid.Views.Grid
 
     public class GridOptionsView
     {
+        public DefaultBoolean ColumnHeaderAutoHeight { get; set; }
+        public GridBestFitMode BestFitMode { get; set; }
+        public DevExpress.XtraGrid.Views.Base.GridAnimationType AnimationType { get; set; }
+        /// <summary>How many rows BestFitColumns measures (-1: all).</summary>
+        public int BestFitMaxRowCount { get; set; } = -1;
         public bool ShowIndicator { get; set; } = true;
         public ShowFilterPanelMode ShowFilterPanelMode { get; set; }
         public bool ShowGroupPanel { get; set; } = true;
@@ -978,6 +1007,9 @@ namespace DevExpress.XtraGrid.Views.Grid
 
     public class GridOptionsCustomization
     {
+        public DefaultBoolean AllowMergedGrouping { get; set; }
+        public bool AllowRowSizing { get; set; }
+        public bool CustomizationFormSearchBoxVisible { get; set; }
         public bool AllowGroup { get; set; } = true;
         public bool AllowColumnMoving { get; set; } = true;
         public bool AllowColumnResizing { get; set; } = true;
@@ -989,6 +1021,7 @@ namespace DevExpress.XtraGrid.Views.Grid
 
     public class GridOptionsMenu
     {
+        public bool ShowGroupSortSummaryItems { get; set; } = true;
         public bool ShowAutoFilterRowItem { get; set; } = true;
         public bool EnableColumnMenu { get; set; } = true;
         public bool EnableFooterMenu { get; set; } = true;
@@ -1036,7 +1069,8 @@ namespace DevExpress.XtraGrid.Views.Grid
         public event CustomRowCellEditEventHandler CustomRowCellEdit;
         /// <summary>Raised for each row indicator cell (the row header) being painted.</summary>
         public event RowIndicatorCustomDrawEventHandler CustomDrawRowIndicator;
-        public GridOptionsNavigation OptionsNavigation { get; } = new GridOptionsNavigation();
+        public GridOptionsNavigation OptionsNavigation => optionsNavigation ?? (optionsNavigation = new GridOptionsNavigation { View = this });
+        GridOptionsNavigation optionsNavigation;
         int indicatorWidth = -1;
         public int IndicatorWidth { get => indicatorWidth; set { indicatorWidth = value; if (GridControl != null && value > 0) GridControl.Grid.RowHeadersWidth = Math.Max(4, value); } }
         int columnPanelRowHeight = -1;
@@ -1188,6 +1222,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             g.DoubleClick += (s, e) => RaiseDoubleClick(e);
             g.KeyDown += (s, e) => RaiseKeyDown(e);
             g.KeyUp += (s, e) => RaiseKeyUp(e);
+            ApplyTabKey();
             g.KeyPress += (s, e) => RaiseKeyPress(e);
             g.GotFocus += (s, e) => RaiseFocus(true);
             g.LostFocus += (s, e) => RaiseFocus(false);
@@ -1245,8 +1280,10 @@ namespace DevExpress.XtraGrid.Views.Grid
                 if (e.ColumnIndex < 0 || e.RowIndex >= RowCount || !(g.Columns[e.ColumnIndex].Tag is GridColumn col)) return;
                 var app = new AppearanceObject { BackColor = e.CellStyle.BackColor, ForeColor = e.CellStyle.ForeColor, Font = e.CellStyle.Font };
                 var cs = new RowCellStyleEventArgs(e.RowIndex, col, app);
+                ApplyFormatRules(e.RowIndex, col, app);
                 RowCellStyle?.Invoke(this, cs);
                 e.CellStyle.BackColor = app.BackColor; e.CellStyle.ForeColor = app.ForeColor;
+                if (app.Font != null) e.CellStyle.Font = app.Font;
                 var args = new RowCellCustomDrawEventArgs(new GraphicsCache(e.Graphics), e.CellBounds, app, e.RowIndex, col, GetRowCellValue(e.RowIndex, col), Convert.ToString(e.FormattedValue));
                 var pe = e;
                 args.DefaultPainter = () => pe.Paint(pe.CellBounds, DataGridViewPaintParts.All);
@@ -1400,10 +1437,11 @@ namespace DevExpress.XtraGrid.Views.Grid.ViewInfo
     }
 
     /// <summary>Layout of a grid view: the header cells with their bounds (an indicator cell first when shown).</summary>
-    public class GridViewInfo
+    public partial class GridViewInfo
     {
         public GridViewInfo(GridView view)
         {
+            this.view = view;
             var g = view.GridControl?.Grid;
             ColumnsInfo = new List<GridColumnInfoArgs>();
             if (g == null) return;

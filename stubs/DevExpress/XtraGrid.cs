@@ -70,10 +70,16 @@ namespace DevExpress.XtraGrid
         /// <summary>The view shown at a point of the grid: its MainView (details open in their own window).</summary>
         public BaseView GetViewAt(Point pt) => ClientRectangle.Contains(pt) ? MainView : null;
         public GridLevelNode LevelTree { get; } = new GridLevelNode();
-        public bool UseEmbeddedNavigator { get; set; }
-        Control embeddedNavigator;
-        /// <summary>The record navigator strip of the grid (its designer sets the margin).</summary>
-        public Control EmbeddedNavigator => embeddedNavigator ?? (embeddedNavigator = new Panel { Dock = DockStyle.Bottom, Height = 22 });
+        /// <summary>Shows the record navigator strip under the rows.</summary>
+        public bool UseEmbeddedNavigator
+        {
+            get => useNavigator;
+            set { useNavigator = value; if (value && !Controls.Contains(EmbeddedNavigator)) { Controls.Add(EmbeddedNavigator); EmbeddedNavigator.SendToBack(); } EmbeddedNavigator.Visible = value; }
+        }
+        bool useNavigator;
+        GridControlNavigator embeddedNavigator;
+        /// <summary>The record navigator strip of the grid: buttons that move through, add, delete and post rows of the main view.</summary>
+        public GridControlNavigator EmbeddedNavigator => embeddedNavigator ?? (embeddedNavigator = new GridControlNavigator(this));
         public LookAndFeel.UserLookAndFeel LookAndFeel { get; } = new LookAndFeel.UserLookAndFeel(null);
         public bool ShowOnlyPredefinedDetails { get; set; }
         public BaseView MainView
@@ -187,7 +193,7 @@ namespace DevExpress.XtraGrid.Columns
         public string DisplayText { get; }
     }
 
-    public class GridColumn : Component
+    public partial class GridColumn : Component
     {
         string fieldName = "", caption = "";
         bool visible; int visibleIndex = -1, width = 75;

@@ -39,9 +39,20 @@ namespace DevExpress.XtraLayout
 {
     public enum SizeConstraintsType { Default = 0, SupportHorzAlignment, Custom }
 
+    public enum TextAlignModeItem { UseParentOptions = 0, AutoSize, CustomSize, AlignInGroups, AlignInGroupsRecursive, AlignInLayoutControl }
+    public enum TextAlignModeGroup { UseParentOptions = 0, AutoSize, CustomSize, AlignLocal, AlignWithChildren }
+
+    public class OptionsItemText
+    {
+        public int TextToControlDistance { get; set; } = 5;
+        public TextAlignModeGroup TextAlignMode { get; set; }
+    }
+
     public class OptionsFocus
     {
         public bool EnableAutoTabOrder { get; set; } = true;
+        /// <summary>Whether Tab stops on a tabbed group's headers (the headers here are labels, which take no focus).</summary>
+        public bool AllowFocusTabbedGroups { get; set; } = true;
     }
 
     public class LayoutOptionsView
@@ -85,12 +96,18 @@ namespace DevExpress.XtraLayout
         }
         public AppearanceObject AppearanceItemCaption { get; } = new AppearanceObject();
         internal virtual LayoutControl Owner => Parent?.Owner;
+        /// <summary>How the caption's width is found: CustomSize takes TextSize, AutoSize measures the text.</summary>
+        public TextAlignModeItem TextAlignMode { get; set; }
+        /// <summary>Pixels between the caption and the control (-1: the group's setting).</summary>
+        public int TextToControlDistance { get; set; } = -1;
     }
 
     /// <summary>An item that holds a control.</summary>
-    public class LayoutControlItem : BaseLayoutItem
+    public class LayoutControlItem : LayoutItem
     {
-        public Control Control { get; set; }
+        Control control;
+        /// <summary>The control the item places; a control set in code joins the layout control.</summary>
+        public Control Control { get => control; set { control = value; Owner?.UpdateLayout(); } }
         public ContentAlignment ControlAlignment { get; set; } = ContentAlignment.MiddleLeft;
         public bool TrimClientAreaToControl { get; set; } = true;
         public bool FillControlToClientArea { get; set; } = true;
@@ -138,7 +155,18 @@ namespace DevExpress.XtraLayout
         public bool GroupBordersVisible { get; set; } = true;
         public DevExpress.XtraLayout.Utils.Padding Spacing { get; set; }
         public DefaultBoolean EnableIndentsWithoutBorders { get; set; }
-        internal override LayoutControl Owner => Root ?? Parent?.Owner;
+        public OptionsItemText OptionsItemText { get; } = new OptionsItemText();
+        /// <summary>Adds a new control item under the group's lowest item, as wide as the group's widest item.</summary>
+        public LayoutControlItem AddItem()
+        {
+            int bottom = 0, width = Size.Width > 0 ? Size.Width - Indents.Horizontal : 0;
+            foreach (var i in Items) { bottom = Math.Max(bottom, i.Location.Y + i.Size.Height); width = Math.Max(width, i.Location.X + i.Size.Width); }
+            var item = new LayoutControlItem { Location = new Point(0, bottom), Size = new Size(Math.Max(width, 50), 24) };
+            Items.Add(item);
+            return item;
+        }
+        internal TabbedControlGroup Tabbed;
+        internal override LayoutControl Owner => Root ?? Parent?.Owner ?? Tabbed?.Owner;
         /// <summary>The indents around the group's items: left, top, right, bottom.</summary>
         internal System.Windows.Forms.Padding Indents => GroupBordersVisible ? new System.Windows.Forms.Padding(12, 30, 12, 12)
             : EnableIndentsWithoutBorders == DefaultBoolean.True ? new System.Windows.Forms.Padding(10) : System.Windows.Forms.Padding.Empty;
@@ -157,6 +185,9 @@ namespace DevExpress.XtraLayout
         public bool AllowCustomization { get; set; } = true;
         public bool AllowCustomizationMenu { get; set; } = true;
         public OptionsFocus OptionsFocus { get; } = new OptionsFocus();
+        /// <summary>Whether the layout scrolls (kept as set: the items are placed in the control's area).</summary>
+        public bool AutoScroll { get; set; }
+        public LayoutFocusHelper FocusHelper => new LayoutFocusHelper(this);
         public LayoutOptionsView OptionsView { get; } = new LayoutOptionsView();
         void ISupportInitialize.BeginInit() => initCount++;
         void ISupportInitialize.EndInit() { if (initCount > 0) initCount--; UpdateLayout(); }
@@ -183,27 +214,60 @@ namespace DevExpress.XtraLayout
             foreach (var item in group.Items)
             {
                 if (item is LayoutControlGroup g) { Place(g, inner); continue; }
+                if (item is TabbedControlGroup tg) { PlaceTabs(tg, inner); continue; }
                 var r = new Rectangle(new Point(inner.X + item.Location.X, inner.Y + item.Location.Y), item.Size);
                 var pad = item.Padding;
                 r = new Rectangle(r.X + pad.Left, r.Y + pad.Top, Math.Max(0, r.Width - pad.Left - pad.Right), Math.Max(0, r.Height - pad.Top - pad.Bottom));
+                int gap = item.TextToControlDistance >= 0 ? item.TextToControlDistance : group.OptionsItemText.TextToControlDistance;
                 if (item.TextVisible && item.Text.Length > 0)
                 {
-                    var t = item.TextSize.IsEmpty ? TextRenderer.MeasureText(item.Text, Font) : item.TextSize;
+                    var mode = item.TextAlignMode == TextAlignModeItem.UseParentOptions ? group.OptionsItemText.TextAlignMode : (TextAlignModeGroup)item.TextAlignMode;
+                    var t = item.TextSize.IsEmpty || mode == TextAlignModeGroup.AutoSize ? TextRenderer.MeasureText(item.Text, Font) : item.TextSize;
                     var cap = new Label { Text = item.Text, AutoSize = false, BackColor = Color.Transparent, Enabled = item.Enabled, Visible = item.Visible };
                     if (item.AppearanceItemCaption.Options.UseFont) cap.Font = item.AppearanceItemCaption.Font;
-                    if (item.TextLocation == Locations.Top) { cap.Bounds = new Rectangle(r.X, r.Y, r.Width, t.Height); r.Y += t.Height + 3; r.Height -= t.Height + 3; }
-                    else { cap.Bounds = new Rectangle(r.X, r.Y, t.Width, Math.Max(t.Height, r.Height)); r.X += t.Width + 5; r.Width -= t.Width + 5; }
+                    if (item.TextLocation == Locations.Top) { cap.Bounds = new Rectangle(r.X, r.Y, r.Width, t.Height); r.Y += t.Height + gap; r.Height -= t.Height + gap; }
+                    else { cap.Bounds = new Rectangle(r.X, r.Y, t.Width, Math.Max(t.Height, r.Height)); r.X += t.Width + gap; r.Width -= t.Width + gap; }
                     if (item is SimpleLabelItem sli) cap.Click += (s, e) => sli.RaiseClick();
                     captions.Add(cap); Controls.Add(cap);
                 }
                 if (item is LayoutControlItem li && li.Control != null)
                 {
+                    if (li.Control.Parent != this) Controls.Add(li.Control);
                     if (!li.FillControlToClientArea) r = Align(r, li.Control.Size, li.ControlAlignment);
                     li.Control.Bounds = r;
                     li.Control.Enabled = item.Enabled;
                     li.Control.Visible = item.Visible;
                 }
             }
+        }
+        /// <summary>A tabbed group: a header label per page (a click selects it), then the selected page's items; the
+        /// other pages' controls are hidden.</summary>
+        void PlaceTabs(TabbedControlGroup tg, Point inner)
+        {
+            var area = new Rectangle(new Point(inner.X + tg.Location.X, inner.Y + tg.Location.Y), tg.Size);
+            int x = area.X, header = tg.ShowTabHeader == DefaultBoolean.False ? 0 : 26;
+            foreach (var page in tg.TabPages)
+            {
+                if (!page.Visible) continue;
+                if (header > 0)
+                {
+                    var look = page == tg.SelectedTabPage ? tg.AppearanceTabPage.HeaderActive : tg.AppearanceTabPage.Header;
+                    var cap = new Label { Text = page.Text, AutoSize = true, Location = new Point(x, area.Y + 4), BorderStyle = page == tg.SelectedTabPage ? BorderStyle.FixedSingle : BorderStyle.None };
+                    if (look.Options.UseFont) cap.Font = look.Font;
+                    var p = page; cap.Click += (s, e) => tg.SelectedTabPage = p;
+                    captions.Add(cap); Controls.Add(cap);
+                    x += cap.PreferredWidth + 8;
+                }
+                if (page == tg.SelectedTabPage) Place(page, new Point(area.X - page.Location.X, area.Y + header - page.Location.Y));
+                else HideControls(page);
+            }
+        }
+        static void HideControls(LayoutControlGroup group)
+        {
+            foreach (var item in group.Items)
+                if (item is LayoutControlGroup g) HideControls(g);
+                else if (item is TabbedControlGroup tg) foreach (var p in tg.TabPages) HideControls(p);
+                else if (item is LayoutControlItem li && li.Control != null) li.Control.Visible = false;
         }
         /// <summary>A control of its own size placed in the item's area by the item's ControlAlignment.</summary>
         static Rectangle Align(Rectangle area, Size size, ContentAlignment a)

@@ -29,6 +29,9 @@ namespace DevExpress.XtraPdfViewer
 
         public void CloseDocument() { DocumentFilePath = null; }
 
+        /// <summary>Sends the loaded file to the default printer.</summary>
+        public void Print() => Print(null);
+
         /// <summary>Sends the loaded file to the settings' printer.</summary>
         public void Print(DevExpress.Pdf.PdfPrinterSettings settings)
         {

@@ -89,7 +89,7 @@ namespace DevExpress.XtraReports.UI
             foreach (var s in chart.SeriesSerializable)
             {
                 yield return s.Name ?? "";
-                foreach (var p in s.Points(chart.DataSource)) yield return "    " + p.Key + ": " + p.Value;
+                foreach (var p in s.DataPoints(chart.DataSource)) yield return "    " + p.Key + ": " + p.Value;
             }
         }
 

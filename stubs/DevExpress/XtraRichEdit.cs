@@ -2,6 +2,7 @@
 // Only the members the project's files call; RTF is read with WinForms' RichTextBox.
 using System;
 using System.IO;
+using System.Linq;
 using System.Windows.Forms;
 
 namespace DevExpress.XtraRichEdit
@@ -13,6 +14,12 @@ namespace DevExpress.XtraRichEdit
     {
         public string Text { get; set; } = "";
         public string RtfText { get; private set; } = "";
+        /// <summary>The document as HTML: its text with the characters HTML reserves escaped, one paragraph per line.</summary>
+        public string HtmlText
+        {
+            get => "<html><body>" + string.Join("", (Text ?? "").Replace("\r\n", "\n").Split('\n').Select(l => "<p>" + System.Net.WebUtility.HtmlEncode(l) + "</p>")) + "</body></html>";
+            set { RtfText = ""; Text = DevExpress.XtraEditors.Repository.HtmlTextOf.ToText(value); }
+        }
 
         public void LoadDocument(string fileName, DocumentFormat format)
         {
@@ -23,6 +30,18 @@ namespace DevExpress.XtraRichEdit
                 using (var box = new RichTextBox()) { box.Rtf = content; Text = box.Text; }
             }
             else Text = content;
+        }
+
+        /// <summary>Loads a document held in memory (RTF bytes or plain text).</summary>
+        public void LoadDocument(byte[] buffer, DocumentFormat format)
+        {
+            var content = System.Text.Encoding.UTF8.GetString(buffer ?? new byte[0]);
+            if (format == DocumentFormat.Rtf || content.StartsWith("{\\rtf"))
+            {
+                RtfText = content;
+                using (var box = new RichTextBox()) { box.Rtf = content; Text = box.Text; }
+            }
+            else { RtfText = ""; Text = content; }
         }
 
         public void Dispose() { }

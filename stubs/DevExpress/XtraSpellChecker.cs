@@ -71,8 +71,12 @@ namespace DevExpress.XtraSpellChecker
         public DictionaryCollection Dictionaries => Shared;
     }
 
+    public enum SpellingFormType { Outlook = 0, Word }
+
     public class SpellChecker : Component
     {
+        /// <summary>The look of the spelling dialog; the stand-in marks misspelt words beside the control in either case.</summary>
+        public SpellingFormType SpellingFormType { get; set; }
         readonly ErrorProvider marks = new ErrorProvider { BlinkStyle = ErrorBlinkStyle.NeverBlink };
         readonly HashSet<Control> watched = new HashSet<Control>();
         readonly Dictionary<Control, OptionsSpelling> options = new Dictionary<Control, OptionsSpelling>();

@@ -39,8 +39,12 @@ namespace DevExpress.XtraTab
         public bool PageVisible { get => pageVisible; set { pageVisible = value; Owner?.SyncPages(); } }
         public bool PageEnabled { get; set; } = true;
         public Image Image { get; set; }
-        public AppearanceObject Appearance { get; } = new AppearanceObject();
+        public PageAppearance Appearance { get; } = new PageAppearance();
         public XtraTabControl TabControl => Owner;
+        /// <summary>The hint shown over the page's tab.</summary>
+        public string Tooltip { get => ToolTipText; set => ToolTipText = value; }
+        public PageImageOptions ImageOptions => imageOptions ?? (imageOptions = new PageImageOptions(this));
+        PageImageOptions imageOptions;
     }
 
     public class XtraTabPageCollection : IEnumerable<XtraTabPage>, IEnumerable
@@ -64,6 +68,26 @@ namespace DevExpress.XtraTab
         IEnumerator IEnumerable.GetEnumerator() => list.GetEnumerator();
     }
 
+    /// <summary>The looks of a tab page: the page itself and its header in each state.</summary>
+    public class PageAppearance : AppearanceObject
+    {
+        public AppearanceObject Header { get; } = new AppearanceObject();
+        public AppearanceObject HeaderActive { get; } = new AppearanceObject();
+        public AppearanceObject HeaderDisabled { get; } = new AppearanceObject();
+        public AppearanceObject HeaderHotTracked { get; } = new AppearanceObject();
+        public AppearanceObject PageClient { get; } = new AppearanceObject();
+    }
+
+    public class PageImageOptions
+    {
+        readonly XtraTabPage page;
+        internal PageImageOptions(XtraTabPage page) { this.page = page; }
+        public Image Image { get => page.Image; set => page.Image = value; }
+    }
+
+    public enum TabHeaderLocation { Top = 0, Bottom, Left, Right }
+    public enum TabOrientation { Default = 0, Horizontal, Vertical }
+
     [Flags] public enum TabButtons { None = 0, Default = 1, Prev = 2, Next = 4, Close = 8 }
     public enum TabButtonShowMode { Default, Always, WhenNeeded, Never }
 
@@ -82,6 +106,27 @@ namespace DevExpress.XtraTab
         public DefaultBoolean ShowTabHeader { get; set; }
         public TabButtons HeaderButtons { get; set; } = TabButtons.Default;
         public TabButtonShowMode HeaderButtonsShowMode { get; set; }
+        public PageAppearance AppearancePage { get; } = new PageAppearance();
+        /// <summary>The control's look: its back colour fills the area around the pages.</summary>
+        public new AppearanceObject Appearance { get; } = new AppearanceObject();
+        public DevExpress.XtraEditors.Controls.BorderStyles BorderStyle { get; set; }
+        public TabOrientation HeaderOrientation { get; set; }
+        /// <summary>The side the tab headers stand on.</summary>
+        public TabHeaderLocation HeaderLocation
+        {
+            get => Alignment == TabAlignment.Bottom ? TabHeaderLocation.Bottom : Alignment == TabAlignment.Left ? TabHeaderLocation.Left : Alignment == TabAlignment.Right ? TabHeaderLocation.Right : TabHeaderLocation.Top;
+            set => Alignment = value == TabHeaderLocation.Bottom ? TabAlignment.Bottom : value == TabHeaderLocation.Left ? TabAlignment.Left : value == TabHeaderLocation.Right ? TabAlignment.Right : TabAlignment.Top;
+        }
+        DefaultBoolean headerAutoFill = DefaultBoolean.Default; int tabPageWidth;
+        /// <summary>True stretches the tab headers across the whole strip.</summary>
+        public DefaultBoolean HeaderAutoFill { get => headerAutoFill; set { headerAutoFill = value; ApplyHeaderSize(); } }
+        /// <summary>A fixed width for every tab header (0: each fits its text).</summary>
+        public int TabPageWidth { get => tabPageWidth; set { tabPageWidth = value; ApplyHeaderSize(); } }
+        void ApplyHeaderSize()
+        {
+            if (tabPageWidth > 0) { SizeMode = TabSizeMode.Fixed; ItemSize = new Size(tabPageWidth, ItemSize.Height); }
+            else SizeMode = headerAutoFill == DefaultBoolean.True ? TabSizeMode.FillToRight : TabSizeMode.Normal;
+        }
         /// <summary>Raised, with the tab selected, by a middle click on a tab header or its right-click "Close", when HeaderButtons holds Close.</summary>
         public event EventHandler CloseButtonClick;
         protected override void OnMouseUp(MouseEventArgs e)

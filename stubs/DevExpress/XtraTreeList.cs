@@ -22,6 +22,8 @@ namespace DevExpress.XtraTreeList
     }
     public class TreeListOptionsCustomization
     {
+        public bool ShowBandsInCustomizationForm { get; set; } = true;
+        public bool AllowChangeBandParent { get; set; }
         public bool AllowBandMoving { get; set; } = true;
         public bool AllowBandResizing { get; set; } = true;
         public bool AllowColumnMoving { get; set; } = true;
@@ -30,6 +32,8 @@ namespace DevExpress.XtraTreeList
     }
     public class TreeListOptionsBehavior
     {
+        /// <summary>Checking a node checks its children (and a parent follows its children).</summary>
+        public bool AllowRecursiveNodeChecking { get; set; }
         public bool Editable { get; set; } = true;
         public bool ReadOnly { get; set; }
         public bool AllowExpandOnDblClick { get; set; } = true;
@@ -39,6 +43,8 @@ namespace DevExpress.XtraTreeList
     }
     public class TreeListOptionsSelection
     {
+        public bool KeepSelectedOnClick { get; set; } = true;
+        public bool UseIndicatorForSelection { get; set; } = true;
         public bool MultiSelect { get; set; }
         public bool EnableAppearanceFocusedCell { get; set; } = true;
         public bool SelectNodesOnRightClick { get; set; }
@@ -51,6 +57,11 @@ namespace DevExpress.XtraTreeList
     public enum DrawFocusRectStyle { None = 0, CellFocus, RowFocus, RowFullFocus }
     public class TreeListOptionsView
     {
+        public DefaultBoolean ShowBandsMode { get; set; }
+        public bool EnableAppearanceEvenRow { get; set; }
+        public TreeListAnimationType AnimationType { get; set; }
+        public LineStyle TreeLineStyle { get => Owner?.TreeLineStyle ?? lineStyle; set { lineStyle = value; if (Owner != null) Owner.TreeLineStyle = value; } }
+        LineStyle lineStyle = LineStyle.Percent50;
         public bool ShowColumns { get; set; } = true;
         public bool ShowIndicator { get; set; } = true;
         public bool ShowHorzLines { get; set; } = true;
@@ -137,7 +148,7 @@ namespace DevExpress.XtraTreeList
     }
     public delegate void CustomDrawNodeCheckBoxEventHandler(object sender, CustomDrawNodeCheckBoxEventArgs e);
 
-    public enum NodeChangeTypeEnum { CheckedState }
+    public enum NodeChangeTypeEnum { CheckedState, Add, Remove, Expanded, User1, User2, User3 }
     /// <summary>Raised after a node changed (its check state, by the user or in code).</summary>
     public class NodeChangedEventArgs : NodeEventArgs
     {
@@ -197,7 +208,7 @@ namespace DevExpress.XtraTreeList
     }
 
     /// <summary>A tree of nodes with column values, shown on a WinForms TreeView.</summary>
-    public class TreeList : Control, ISupportInitialize
+    public partial class TreeList : Control, ISupportInitialize
     {
         internal readonly TreeView View;
         TreeListNode focused;
@@ -242,12 +253,13 @@ namespace DevExpress.XtraTreeList
                     CheckBoxRenderer.DrawCheckBox(e.Graphics, new Point(box.Left + 1, box.Top + (box.Height - 13) / 2), n.Checked ? System.Windows.Forms.VisualStyles.CheckBoxState.CheckedDisabled : System.Windows.Forms.VisualStyles.CheckBoxState.UncheckedDisabled);
             };
             View.AfterCollapse += (s, e) => { if (e.Node.Tag is TreeListNode n) { n.expanded = false; AfterCollapse?.Invoke(this, new NodeEventArgs(n)); } };
-            View.AfterCheck += (s, e) => { if (!syncing && e.Node.Tag is TreeListNode n) { bool changed = n.check != e.Node.Checked; n.check = e.Node.Checked; AfterCheckNode?.Invoke(this, new NodeEventArgs(n)); if (changed) RaiseNodeChanged(n); } };
+            View.AfterCheck += (s, e) => { if (!syncing && e.Node.Tag is TreeListNode n) { bool changed = n.check != e.Node.Checked; n.check = e.Node.Checked; AfterCheckNode?.Invoke(this, new NodeEventArgs(n)); if (changed) RaiseNodeChanged(n); if (changed) CheckChildren(n); } };
             View.NodeMouseClick += (s, e) => OnClick(new MouseEventArgs(e.Button, e.Clicks, e.X, e.Y, e.Delta));
             View.NodeMouseDoubleClick += (s, e) => OnDoubleClick(new MouseEventArgs(e.Button, e.Clicks, e.X, e.Y, e.Delta));
             View.MouseDown += (s, e) => OnMouseDown(e);
             View.MouseUp += (s, e) => OnMouseUp(e);
             View.KeyDown += (s, e) => OnKeyDown(e);
+            HookEditAndDrag();
             Size = new Size(200, 200);
         }
         public event EventHandler Load;
@@ -306,6 +318,7 @@ namespace DevExpress.XtraTreeList
                 syncing = true;
                 try { View.SelectedNode = value?.ViewNode; } finally { syncing = false; }
                 FocusedNodeChanged?.Invoke(this, new FocusedNodeChangedEventArgs(old, value));
+                AfterFocusNode?.Invoke(this, new NodeEventArgs(value));
             }
         }
         internal int NextId() => nextId++;
@@ -355,7 +368,7 @@ namespace DevExpress.XtraTreeList
                 if (table == null) return;
                 Columns.Clear();
                 foreach (System.Data.DataColumn dc in table.Columns) Columns.AddField(dc.ColumnName);
-                foreach (System.Data.DataRow r in table.Rows) Nodes.Add(r.ItemArray);
+                foreach (System.Data.DataRow r in table.Rows) Nodes.Add(r.ItemArray).Data = r;
             }
         }
 
@@ -417,6 +430,7 @@ namespace DevExpress.XtraTreeList.Columns
     /// <summary>Whether the column's cells may be edited; the tree edits no cells in place, so these are kept only.</summary>
     public class TreeListOptionsColumn
     {
+        public bool ShowInExpressionEditor { get; set; } = true;
         public bool AllowEdit { get; set; } = true;
         public bool ReadOnly { get; set; }
         public bool ShowInCustomizationForm { get; set; } = true;
@@ -427,10 +441,12 @@ namespace DevExpress.XtraTreeList.Columns
     }
     public class TreeListOptionsColumnFilter
     {
+        public bool AllowAutoFilter { get; set; } = true;
         public bool AllowFilter { get; set; } = true;
     }
     public class TreeListColumn
     {
+        public Data.UnboundColumnType UnboundType { get; set; }
         string caption = "";
         internal TreeList Owner;
         public string FieldName { get; set; } = "";
@@ -472,7 +488,7 @@ namespace DevExpress.XtraTreeList.Columns
 namespace DevExpress.XtraTreeList.Nodes
 {
     /// <summary>A node: its column values, child nodes and state.</summary>
-    public class TreeListNode
+    public partial class TreeListNode
     {
         protected internal TreeListNodes owner;
         readonly Dictionary<object, object> values = new Dictionary<object, object>();
@@ -540,7 +556,7 @@ namespace DevExpress.XtraTreeList.Nodes
     }
 
     /// <summary>Child nodes of a tree list or of a node; adding one adds its TreeNode to the view.</summary>
-    public class TreeListNodes : IEnumerable<TreeListNode>, IEnumerable
+    public partial class TreeListNodes : IEnumerable<TreeListNode>, IEnumerable
     {
         readonly List<TreeListNode> list = new List<TreeListNode>();
         TreeList tree;

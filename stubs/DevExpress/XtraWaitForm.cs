@@ -36,5 +36,22 @@ namespace DevExpress.XtraWaitForm
         public string Caption { get => caption.Text; set => caption.Text = value ?? ""; }
         public string Description { get => description.Text; set => description.Text = value ?? ""; }
         public bool ShowDescription { get => description.Visible; set => description.Visible = value; }
+        /// <summary>Where the caption and description stand in the panel.</summary>
+        public ContentAlignment ContentAlignment { get => caption.TextAlign; set { caption.TextAlign = value; description.TextAlign = value; } }
+        /// <summary>Milliseconds between steps of the progress animation.</summary>
+        public int FrameInterval { get => bar.MarqueeAnimationSpeed; set => bar.MarqueeAnimationSpeed = Math.Max(1, value); }
+        public int FrameCount { get; set; }
+        public new DevExpress.XtraEditors.Controls.BorderStyles BorderStyle
+        {
+            get => borderStyle;
+            set { borderStyle = value; Invalidate(); }
+        }
+        DevExpress.XtraEditors.Controls.BorderStyles borderStyle;
+        protected override void OnPaint(PaintEventArgs e)
+        {
+            base.OnPaint(e);
+            if (borderStyle != DevExpress.XtraEditors.Controls.BorderStyles.NoBorder && borderStyle != DevExpress.XtraEditors.Controls.BorderStyles.Default)
+                e.Graphics.DrawRectangle(SystemPens.ControlDark, 0, 0, Width - 1, Height - 1);
+        }
     }
 }

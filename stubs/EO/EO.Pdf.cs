@@ -39,6 +39,13 @@ namespace EO.Pdf
         public PdfContentCollection Contents => new PdfContentCollection(this);
     }
 
+    /// <summary>Carries the page that a render event is about.</summary>
+    public class PdfPageEventArgs : EventArgs
+    {
+        public PdfPageEventArgs(PdfPage page) { Page = page; }
+        public PdfPage Page { get; }
+    }
+
     public class PdfContentCollection
     {
         private readonly PdfPage owner;
@@ -157,9 +164,12 @@ namespace EO.Pdf
             ConvertHtml(html, doc);
         }
 
-        public static void ConvertHtml(string html, PdfDocument doc)
+        /// <summary>Images (img tags) are laid out, not drawn: the result tells where each landed.</summary>
+        public static HtmlToPdfResult ConvertHtml(string html, PdfDocument doc)
         {
-            var lines = HtmlText.ToLines(html);
+            var result = new HtmlToPdfResult();
+            var images = result.HtmlDocument.Elements;
+            var lines = HtmlText.ToLines(HtmlText.MarkImages(html, images));
             var header = HtmlText.ToLines(Options.HeaderHtmlFormat).FirstOrDefault();
             var footer = HtmlText.ToLines(Options.FooterHtmlFormat).FirstOrDefault();
             var area = Options.OutputArea;
@@ -168,6 +178,10 @@ namespace EO.Pdf
             int perPage;
             using (var b = new Bitmap(1, 1)) using (var g = Graphics.FromImage(b))
                 perPage = Math.Max(1, (int)(area.Height * 72 / (g.MeasureString("Ag", font).Height * 72 / g.DpiY)));
+            // An image takes as many (empty) lines as its height needs.
+            for (int i = lines.Count - 1; i >= 0; i--)
+                if (HtmlText.ImageAt(lines[i], images) is HtmlElement el)
+                    lines.InsertRange(i + 1, Enumerable.Repeat("", Math.Max(0, (int)Math.Ceiling(el.Size.Height / (area.Height / perPage)) - 1)));
             int at = 0;
             do
             {
@@ -185,17 +199,42 @@ namespace EO.Pdf
                         float y = area.Top;
                         float lh = g.MeasureString("Ag", font).Height / dpi;
                         if (header != null) g.DrawString(header, font, Brushes.Black, area.Left * dpi, (area.Top - lh * 1.5f) * dpi);
-                        foreach (var l in chunk) { g.DrawString(l, font, Brushes.Black, new RectangleF(area.Left * dpi, y * dpi, area.Width * dpi, lh * dpi)); y += lh; }
+                        foreach (var l in chunk)
+                        {
+                            if (HtmlText.ImageAt(l, images) is HtmlElement el) el.Location = new PdfPageLocation(new PdfPage(doc, doc.Doc.PageCount - 1), area.Left, y);
+                            else g.DrawString(l, font, Brushes.Black, new RectangleF(area.Left * dpi, y * dpi, area.Width * dpi, lh * dpi));
+                            y += lh;
+                        }
                         if (footer != null) g.DrawString(footer, font, Brushes.Black, area.Left * dpi, (area.Bottom + lh * 0.5f) * dpi);
                     }
                     Drawing.PdfImage.DrawBitmap(page, bmp, new RectangleF(0, 0, (float)page.Width.Point, (float)page.Height.Point));
                 }
             } while (at < lines.Count);
+            return result;
         }
     }
 
     internal static class HtmlText
     {
+        private const char ImageMark = '\u0001';
+
+        /// <summary>Puts each img tag on a line of its own as a mark, and adds it to images (id, src, size).</summary>
+        public static string MarkImages(string html, List<HtmlElement> images)
+        {
+            if (string.IsNullOrEmpty(html)) return html;
+            return Regex.Replace(html, @"<img\b[^>]*>", m =>
+            {
+                string Attr(string name) { var a = Regex.Match(m.Value, name + @"\s*=\s*(?:""([^""]*)""|'([^']*)'|([^\s>]+))", RegexOptions.IgnoreCase); return a.Success ? a.Groups[1].Value + a.Groups[2].Value + a.Groups[3].Value : null; }
+                float Px(string v) => float.TryParse(Regex.Match(v ?? "", @"[\d.]+").Value, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, out var f) ? f / 96f : 1f;
+                images.Add(new HtmlElement { ID = Attr("id"), Src = Attr("src"), Size = new SizeF(Px(Attr("width")), Px(Attr("height"))) });
+                return "<br>" + ImageMark + (images.Count - 1) + "<br>";
+            }, RegexOptions.IgnoreCase);
+        }
+
+        /// <summary>The image a marked line stands for, else null.</summary>
+        public static HtmlElement ImageAt(string line, List<HtmlElement> images) =>
+            line.Length > 1 && line[0] == ImageMark && int.TryParse(line.Substring(1), out int i) && i < images.Count ? images[i] : null;
+
         /// <summary>The text of the HTML as lines: block tags break lines, other tags go, entities are decoded.</summary>
         public static List<string> ToLines(string html)
         {

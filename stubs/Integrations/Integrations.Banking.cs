@@ -8,6 +8,12 @@ using System.IO;
 
 namespace Integrations.Banking
 {
+    /// <summary>The integration partners the banking features support, by their IntegrationPartnerID (the ids of AlmeVo.Enums.IntegrationPartners).</summary>
+    public enum SupportedBankIntegrationPartners
+    {
+        EWB = 3
+    }
+
     /// <summary>The bank partner a connector is built for.</summary>
     public class BankIntegrationPartner
     {
@@ -21,6 +27,16 @@ namespace Integrations.Banking
         public string BaseUrl { get; set; }
         public string ClientId { get; set; }
         public string ClientSecret { get; set; }
+    }
+
+    /// <summary>Bank partners the statement lists tell apart by their IntegrationPartnerID.</summary>
+    public static class BankPartner
+    {
+        public enum IntegrationPartnerIDs
+        {
+            /// <summary>Lists its statements as "date - type" (the type also names the statement to fetch).</summary>
+            Gingham = 16
+        }
     }
 
     /// <summary>What every bank connector offers.</summary>

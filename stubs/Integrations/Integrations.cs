@@ -6,6 +6,7 @@ namespace Integrations
     /// <summary>Integration partners by their IntegrationPartnerID (the ids AlmeVo.Enums.IntegrationPartners gives them).</summary>
     public enum IntegrationPartners
     {
+        Foundation = 4,
         JPMorgan = 6
     }
 
@@ -24,5 +25,15 @@ namespace Integrations
         public string ClientId { get; set; }
         public string ClientSecret { get; set; }
         public string Token { get; set; }
+    }
+
+    /// <summary>The check-image partners of a bank (Bank.IntegrationPartnerID); which number the maker gave
+    /// Goura no file says: this one follows the bank partner ids in Integrations.Banking.</summary>
+    public static class CBBank
+    {
+        public enum IntegrationPartnerTypes
+        {
+            Goura = 17
+        }
     }
 }

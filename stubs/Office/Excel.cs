@@ -35,6 +35,9 @@ namespace Microsoft.Office.Interop.Excel
         public XlWindowState WindowState { get; set; } = XlWindowState.xlNormal;
         public bool Visible { get; set; }
         public void Quit() { Workbooks.Close(); }
+        /// <summary>The first sheet of the workbook opened or added last.</summary>
+        public object ActiveSheet => Workbooks.Active?.Worksheets[1];
+        public Window ActiveWindow => new Window(this);
     }
 
     public class Workbooks
@@ -57,6 +60,7 @@ namespace Microsoft.Office.Interop.Excel
         }
 
         public void Close() { open.Clear(); }
+        internal Workbook Active => open.Count > 0 ? open[open.Count - 1] : null;
     }
 
     public class Workbook
@@ -89,6 +93,8 @@ namespace Microsoft.Office.Interop.Excel
         public Worksheet this[object index] => sheets[Convert.ToInt32(index) - 1];
         internal IEnumerable<Worksheet> All => sheets;
         public int Count => sheets.Count;
+        /// <summary>Shows the sheets' pictures in a print preview window.</summary>
+        public void PrintPreview(object EnableChanges = null) => SheetPrinting.Preview(sheets);
         /// <summary>A new empty sheet, put before the first one as Excel puts it before the active sheet.</summary>
         public object Add(object Before = null, object After = null, object Count = null, object Type = null)
         {
@@ -105,6 +111,7 @@ namespace Microsoft.Office.Interop.Excel
         private readonly SortedDictionary<int, Range> columns = new SortedDictionary<int, Range>();
         internal Worksheet(string text) { this.text = text; UsedRange = new Range(); }
         public Range UsedRange { get; }
+        public Shapes Shapes { get; } = new Shapes();
         public string Name { get; set; } = "";
         internal Sheets Owner { get; set; }
         /// <summary>Takes the sheet out of its workbook.</summary>
@@ -138,6 +145,18 @@ namespace Microsoft.Office.Interop.Excel
             return block;
         }
 
+        /// <summary>The one-based row (a column index given with it is not used): its formatting goes to each cell written in that row so far.</summary>
+        public Range Rows(object RowIndex, object ColumnIndex = null)
+        {
+            int r = Convert.ToInt32(RowIndex);
+            var row = new Range { Row = r };
+            if (cells.TryGetValue(r, out var rowCells)) row.Parts.AddRange(rowCells.Values);
+            row.Font.Targets.AddRange(row.Parts.ConvertAll(p => p.Font));
+            row.Interior.Targets.AddRange(row.Parts.ConvertAll(p => p.Interior));
+            row.Borders.Targets.AddRange(row.Parts.ConvertAll(p => p.Borders));
+            return row;
+        }
+
         /// <summary>The one-based column, for its width and alignment.</summary>
         public Range Columns(object ColumnIndex)
         {
@@ -145,6 +164,14 @@ namespace Microsoft.Office.Interop.Excel
             int c = ColumnIndex is string letters ? ColumnNumber(letters.Split(':')[0]) : Convert.ToInt32(ColumnIndex);
             if (!columns.TryGetValue(c, out var col)) columns[c] = col = new Range();
             return col;
+        }
+
+        /// <summary>All the sheet's columns (those given a width or alignment so far), for fitting their widths.</summary>
+        public Range Columns()
+        {
+            var all = new Range();
+            all.Parts.AddRange(columns.Values);
+            return all;
         }
 
         static int ColumnNumber(string letters)
@@ -212,6 +239,8 @@ namespace Microsoft.Office.Interop.Excel
         }
         /// <summary>Column widths are not kept by this stand-in, so there is nothing to fit.</summary>
         public object AutoFit() => true;
+        /// <summary>Selecting shows in an Excel window only, and there is none here.</summary>
+        public object Select() => true;
     }
 
     /// <summary>Character formatting of a cell or block; set on a block it goes to each cell.</summary>
@@ -260,5 +289,21 @@ namespace Microsoft.Office.Interop.Excel
     {
         public string PrintTitleRows { get; set; } = "";
         public XlPageOrientation Orientation { get; set; } = XlPageOrientation.xlPortrait;
+        public string LeftHeader { get; set; } = "";
+        public string CenterHeader { get; set; } = "";
+        public string RightHeader { get; set; } = "";
+        public string LeftFooter { get; set; } = "";
+        public string CenterFooter { get; set; } = "";
+        public string RightFooter { get; set; } = "";
+        public object PrintQuality { get; set; }
+        public bool CenterHorizontally { get; set; }
+        public bool CenterVertically { get; set; }
+        public bool Draft { get; set; }
+        public bool BlackAndWhite { get; set; }
+        public object Zoom { get; set; } = 100;
+        public object FitToPagesWide { get; set; } = 1;
+        public object FitToPagesTall { get; set; } = 1;
+        public Page EvenPage { get; } = new Page();
+        public Page FirstPage { get; } = new Page();
     }
 }

@@ -4,6 +4,25 @@ using System.Collections.Generic;
 
 namespace Microsoft.Office.Interop.Outlook
 {
+    /// <summary>The Outlook application. No Outlook runs here, so its explorer has nothing selected.</summary>
+    public class Application
+    {
+        public Explorer ActiveExplorer() => new Explorer();
+    }
+
+    public class Explorer
+    {
+        public Selection Selection { get; } = new Selection();
+    }
+
+    /// <summary>The items selected in an explorer, numbered from 1 as in Outlook.</summary>
+    public class Selection
+    {
+        private readonly List<object> items = new List<object>();
+        public int Count => items.Count;
+        public object this[int index] => items[index - 1];
+    }
+
     public class MailItem
     {
         public string Subject { get; set; } = "";

@@ -25,7 +25,7 @@ namespace Microsoft.Office.Interop.Word
 
     [System.Runtime.InteropServices.ProgId("Word.Application")]
     [System.Runtime.InteropServices.Guid("000209FF-0000-0000-C000-000000000046")]
-    public class Application
+    public partial class Application
     {
         public Application() { Documents = new Documents(this); }
         public Documents Documents { get; }
@@ -72,7 +72,7 @@ namespace Microsoft.Office.Interop.Word
         System.Collections.IEnumerator System.Collections.IEnumerable.GetEnumerator() => open.GetEnumerator();
     }
 
-    public class Document
+    public partial class Document
     {
         private readonly Documents owner;
         private byte[] content;
@@ -158,14 +158,14 @@ namespace Microsoft.Office.Interop.Word
         public Selection Selection { get; } = new Selection();
     }
 
-    public class Range { }
+    public partial class Range { }
 
     public class Font
     {
         public float Size { get; set; } = 11f;
     }
 
-    public class ParagraphFormat
+    public partial class ParagraphFormat
     {
         public float SpaceBefore { get; set; }
         public int SpaceBeforeAuto { get; set; }

@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 
-Namespace NaviSupportService
+Namespace PrisarixSupportService
     
     ''' <summary>
     ''' Uses the same interface name and Action URIs as CaliberSupportSVC.SupportFxtns but a

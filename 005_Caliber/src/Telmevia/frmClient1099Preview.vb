@@ -79,7 +79,7 @@ Public Class frmClient1099Preview
     Private Function GetThreshold() As Decimal
 
         Dim threshValue As String = ""
-        Globals.DT.GetSettingValue("IRS_Form1099_Reporting_Threshold", threshValue, "")
+        Caliber.Globals.DT.GetSettingValue("IRS_Form1099_Reporting_Threshold", threshValue, "")
 
         Dim valThreshold As Decimal = 0
 
@@ -159,7 +159,7 @@ Public Class frmClient1099Preview
                 ar.Add("Rents")
         End Select
         ar.Add(xNullFunctions.sNull(dr("CompanyName")))
-        ar.Add(Functions.FormatCurrency(xNullFunctions.decNull(dr("Amount")), 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault, "$"))
+        ar.Add(Caliber.Functions.FormatCurrency(xNullFunctions.decNull(dr("Amount")), 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault, "$"))
         ar.Add(xNullFunctions.bNull(dr("IsSoleProprietor")))
         ar.Add(xNullFunctions.sNull(dr("SoleProprietorName")))
         ' For a sole proprietor with a blank federal tax ID, the grid shows the decrypted SSN
@@ -185,7 +185,7 @@ Public Class frmClient1099Preview
         Dim ds As New DataSet, errmsg As String = ""
         ' The {0:d} format writes the enum's numeric value.
         Dim thisSelect As String = String.Format("EXEC GetPrinterAdjustments {0:d}, {1}", docType, xNullFunctions.sNull(name, 1))
-        Globals.DT.SelectFill(thisSelect, "PS", ds, errmsg)
+        Caliber.Globals.DT.SelectFill(thisSelect, "PS", ds, errmsg)
         mUDAdjust = 0
         mRLAdjust = 0
         For Each dr As DataRow In ds.Tables("PS").Rows
@@ -202,7 +202,7 @@ Public Class frmClient1099Preview
             LoadPrinterSetting(Me.pd1.PrinterSettings.PrinterName, docTypeToPrint)
             Dim ErrMsg As String = ""
             Dim sUse4DigitYear As String = Nothing
-            Globals.DT.GetSettingValue("Use4DigitYearOn" & docTypeToPrint.ToString, sUse4DigitYear, ErrMsg)
+            Caliber.Globals.DT.GetSettingValue("Use4DigitYearOn" & docTypeToPrint.ToString, sUse4DigitYear, ErrMsg)
             ' Must be set before PopulateForm1099 runs, because each form copies this value when
             ' it is created.
             mUse4DigitYear = sUse4DigitYear.Equals("True")
@@ -360,10 +360,10 @@ Public Class frmClient1099Preview
             For Each ele As Form1099 In mARPrintableItems
                 If Not ele.Printed Then
 
-                    e.Graphics.DrawImage(ele.Form1099, iXOffset, iYOffset)
+                    e.Graphics.DrawImage(ele.kd, iXOffset, iYOffset)
                     ' The image is disposed right after drawing, so an item can be drawn only
                     ' once. Printed must be set together with it.
-                    ele.Form1099.Dispose()
+                    ele.kd.Dispose()
                     ele.Printed = True
                     ' Each form takes an equal slice of the page height. With a page height of
                     ' 1100 and 3 forms per page, each step is 366.67, rounded to 367.
@@ -999,7 +999,7 @@ Public Class frmClient1099Preview
 
     Private Sub btnViewReport_Click(sender As Object, e As EventArgs) Handles btnViewReport.Click
         ' Built from the grid itself, so it reflects the current rows and sort order.
-        Dim myReport As New Reports.DG1099Report(New ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), dgPayments, "1099 Output")
+        Dim myReport As New Reports.DG1099Report(New CaliberData.ConnectionParameters(Caliber.Globals.DT.ConnectionString, Caliber.Globals.DT.URL, Caliber.Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), dgPayments, "1099 Output")
         Dim strErr As String = ""
         If myReport.RunReport(strErr) Then
             ReportGenUtility.Functions.ShowReportViewer(myReport, False)
@@ -1009,7 +1009,7 @@ Public Class frmClient1099Preview
     Private Sub btnViewDetailReport_Click(sender As Object, e As EventArgs) Handles btnViewDetailReport.Click
         ' Passes the clients with shown rows, the threshold and the attorney vendor keys gathered
         ' in LoadList, so the report can filter attorney payments per check.
-        Dim myReport As New Reports.Vendor1099DetailReport(New ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), mARClientIDS, mPeriodEndDate, mPeriodStartDate, "1099 Detail Report", mbTreatCDInvoicesAsStandard, mThreshold, mAttorneyVendorKeys)
+        Dim myReport As New Reports.Vendor1099DetailReport(New CaliberData.ConnectionParameters(Caliber.Globals.DT.ConnectionString, Caliber.Globals.DT.URL, Caliber.Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), mARClientIDS, mPeriodEndDate, mPeriodStartDate, "1099 Detail Report", mbTreatCDInvoicesAsStandard, mThreshold, mAttorneyVendorKeys)
         Dim strErr As String = ""
         If myReport.RunReport(strErr) Then
             ReportGenUtility.Functions.ShowReportViewer(myReport, False)
@@ -1024,7 +1024,7 @@ Public Class frmClient1099Preview
         If myForm.ShowDialog = DialogResult.OK Then
             byVendor = myForm.ByVendor
             ' Runs over the whole period, independent of the grid and of which rows are checked.
-            Dim myReport As New Reports.Vendor1099AllDetailsReport(New ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), mPeriodEndDate, mPeriodStartDate, "1099 All Details Report", mbTreatCDInvoicesAsStandard, byVendor)
+            Dim myReport As New Reports.Vendor1099AllDetailsReport(New CaliberData.ConnectionParameters(Caliber.Globals.DT.ConnectionString, Caliber.Globals.DT.URL, Caliber.Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), mPeriodEndDate, mPeriodStartDate, "1099 All Details Report", mbTreatCDInvoicesAsStandard, byVendor)
             Dim strErr As String = ""
             If myReport.RunReport(strErr) Then
                 ReportGenUtility.Functions.ShowReportViewer(myReport, False)
@@ -1067,10 +1067,10 @@ Public Class frmClient1099Preview
             Try
                 'Prepare existing credentials
                 Dim encUsername As String = ""
-                Globals.DT.GetSettingValue("EllelorUName" & SharedObjects.Globals.gUsr.RefID.ToString, encUsername)
+                Caliber.Globals.DT.GetSettingValue("EllelorUName" & SharedObjects.Globals.gUsr.RefID.ToString, encUsername)
                 If encUsername <> "" Then ellelorUsername = encUsername.DECRYPT64
                 Dim encPassword As String = ""
-                Globals.DT.GetSettingValue("EllelorPWord" & SharedObjects.Globals.gUsr.RefID.ToString, encPassword)
+                Caliber.Globals.DT.GetSettingValue("EllelorPWord" & SharedObjects.Globals.gUsr.RefID.ToString, encPassword)
                 If encPassword <> "" Then ellelorPassword = encPassword.DECRYPT64
 
             Catch ex As Exception
@@ -1092,10 +1092,10 @@ Public Class frmClient1099Preview
             End If
 
             'Establish new credentials as the default for future use
-            Globals.DT.SetSetting("EllelorUName" & SharedObjects.Globals.gUsr.RefID.ToString, ellelorUsername.ENCRYPT64)
+            Caliber.Globals.DT.SetSetting("EllelorUName" & SharedObjects.Globals.gUsr.RefID.ToString, ellelorUsername.ENCRYPT64)
             ' Credentials are saved before anything is sent, so the entered values persist even
             ' when transmission fails.
-            Globals.DT.SetSetting("EllelorPWord" & SharedObjects.Globals.gUsr.RefID.ToString, ellelorPassword.ENCRYPT64)
+            Caliber.Globals.DT.SetSetting("EllelorPWord" & SharedObjects.Globals.gUsr.RefID.ToString, ellelorPassword.ENCRYPT64)
 
             Dim TestCases As EllelorIntegration.AvailableTestCases? = Nothing
 
@@ -1111,8 +1111,8 @@ Public Class frmClient1099Preview
             Me.Cursor = Cursors.WaitCursor
             Application.DoEvents()
 
-            Dim storeXML As String = Globals.gUserSettingsPath & IIf(Globals.gUserSettingsPath.EndsWith("\"), "", "\") & "Temp\ellelor.xml"
-            Dim storeZip As String = Globals.gUserSettingsPath & IIf(Globals.gUserSettingsPath.EndsWith("\"), "", "\") & "\Temp\ellelor.zip"
+            Dim storeXML As String = Caliber.Globals.gUserSettingsPath & IIf(Caliber.Globals.gUserSettingsPath.EndsWith("\"), "", "\") & "Temp\ellelor.xml"
+            Dim storeZip As String = Caliber.Globals.gUserSettingsPath & IIf(Caliber.Globals.gUserSettingsPath.EndsWith("\"), "", "\") & "\Temp\ellelor.zip"
 
             Dim copyIfterator As Integer = 1
             Dim fileDone As Boolean = True
@@ -1124,8 +1124,8 @@ Public Class frmClient1099Preview
                         IO.File.Delete(storeXML)
                         fileDone = False
                     Catch ex As Exception
-                        storeXML = Globals.gUserSettingsPath & "\Temp\ellelor" & copyIfterator.ToString & ".xml"
-                        storeZip = Globals.gUserSettingsPath & "\Temp\ellelor" & copyIfterator.ToString & ".zip"
+                        storeXML = Caliber.Globals.gUserSettingsPath & "\Temp\ellelor" & copyIfterator.ToString & ".xml"
+                        storeZip = Caliber.Globals.gUserSettingsPath & "\Temp\ellelor" & copyIfterator.ToString & ".zip"
                         copyIfterator += 1
                     End Try
                 Else

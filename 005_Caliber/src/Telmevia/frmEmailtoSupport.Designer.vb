@@ -45,7 +45,7 @@ Partial Class frmEmailtoSupport
         Me.barDockControlLeft = New DevExpress.XtraBars.BarDockControl
         Me.barDockControlRight = New DevExpress.XtraBars.BarDockControl
         Me.pnlAttachments = New System.Windows.Forms.Panel()
-        Me.ucAttachments = New TelmeviaDocuments.ucDocumentsGeneral()
+        Me.ucAttachments = New CaliberDocuments.ucDocumentsGeneral()
         CType(Me.btnSend, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.btnClose, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.txtSubject.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -350,6 +350,6 @@ Partial Class frmEmailtoSupport
     Friend WithEvents barDockControlLeft As DevExpress.XtraBars.BarDockControl
     Friend WithEvents barDockControlRight As DevExpress.XtraBars.BarDockControl
     Friend WithEvents pnlAttachments As Panel
-    Friend WithEvents ucAttachments As TelmeviaDocuments.ucDocumentsGeneral
+    Friend WithEvents ucAttachments As CaliberDocuments.ucDocumentsGeneral
 End Class
 End Namespace

@@ -7,47 +7,11 @@ Imports AlmeVo.Enums
 Imports UtilityClasses
 
 
-Namespace Global.Telmevia
+Namespace Global.Caliber
 Partial Public Class frmMain
     Inherits DevExpress.XtraEditors.XtraForm
 
 
-    Private mDTValidationTypes As DataTable
-    Private _apInvoiceEntry As APApplicationLayer.APInvoiceEntry
-    ''' <summary>
-    ''' Key-state flags for the hidden shortcut sequences handled in frmMain_KeyDown and
-    ''' frmMain_KeyUp.
-    ''' </summary>
-    Private mbCTRL, mbALT, mbShift, mbI, mbD, mbZ, mbP As Boolean
-    Private mACHRunAutoApplication As Boolean
-    ''' <summary>
-    ''' The mValidation fields hold the bank and the options chosen in ValidationMenuItemClick. All
-    ''' are set before bwValidation starts.
-    ''' </summary>
-    Private mValidationBank As Bank
-    Private mValidationfp As String
-    Private mValidationbHideTAcctExtension As Boolean
-    Private mValidationbIncludeCurrent As Boolean
-    Private mValidationbIncludePrior As Boolean
-    Private mValidationbIncludeAccount2 As Boolean
-    Private mValidationOutputType As LockboxOutputTypes
-    Private mValidationbRunApplications As Boolean
-    Private mValidationar As ArrayList
-    Private mValidationIncludeBothOwners As Boolean
-    Private mValidationInclude9Digit As Boolean
-    Private mValidationInclude10Digit As Boolean
-    ''' <summary>
-    ''' Holds the UtilityClasses.CustomFile loaded for CustomFile output.
-    ''' </summary>
-    Private mValidationCustomFile As Object
-    Private Property mAdmin As ucAdmin
-    Public WithEvents fStatus As frmStatus
-    Public Property SelectedNode As DevExpress.XtraTreeList.Nodes.TreeListNode
-
-    Friend WithEvents bwValidation As System.ComponentModel.BackgroundWorker
-    Friend WithEvents BarManager1 As DevExpress.XtraBars.BarManager
-    Friend WithEvents tsbCreateValidation As DJBarSubItem
-    Friend WithEvents DepositSettingsToolStripMenuItem As DJBarButtonItem
 
     Private Sub RunAdHocReportGroupToolStripMenuItem_Click(sender As Object, e As EventArgs) _
             Handles RunAdHocReportGroupToolStripMenuItem.ItemClick
@@ -237,12 +201,12 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub TelmeviaWebSettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles _
-        TelmeviaWebSettingsToolStripMenuItem.ItemClick
-        Dim f As New frmTelmeviaWebMaster
+        CaliberWebSettingsToolStripMenuItem.ItemClick
+        Dim f As New frmCaliberWebMaster
         f.ShowDialog()
     End Sub
 
-    Private Sub frmMain_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub frmMain_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         Select Case e.KeyCode
             Case Keys.ControlKey
                 mbCTRL = True
@@ -290,7 +254,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub frmMain_KeyUp(sender As Object, e As KeyEventArgs)
+    Private Sub frmMain_KeyUp(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
         Select Case e.KeyCode
             Case Keys.ControlKey
                 mbCTRL = False
@@ -473,12 +437,12 @@ Partial Public Class frmMain
                             mValidationIncludeBothOwners = fV.IncludeBothOwners
 
                             Dim sfd As New SaveFileDialog
-                            ' PrintDesk writes CSV and TelmeviaXMLBeta writes XML. Every other
+                            ' PrintDesk writes CSV and CaliberXMLBeta writes XML. Every other
                             ' output type defaults to .txt.
                             If mValidationOutputType = LockboxOutputTypes.PrintDesk Then
                                 sfd.Filter = "CSV File (*.csv)|*.csv"
                                 sfd.DefaultExt = ".csv"
-                            ElseIf mValidationOutputType = LockboxOutputTypes.TelmeviaXMLBeta Then
+                            ElseIf mValidationOutputType = LockboxOutputTypes.CaliberXMLBeta Then
                                 sfd.Filter = "XML Document (*.xml)|*.xml"
                                 sfd.DefaultExt = ".xml"
                             Else
@@ -524,7 +488,7 @@ Partial Public Class frmMain
                                 ' no rows, cf stays Nothing and the filter and name set above are
                                 ' kept.
                                 For Each dr As DataRow In ds2.Tables("Outputs").Rows
-                                    Dim cdp = New TelmeviaDataProperties(DT.ConnectionString, DT.URL, DT.ConnectionType)
+                                    Dim cdp = New CaliberDataProperties(DT.ConnectionString, DT.URL, DT.ConnectionType)
                                     cf = New UtilityClasses.CustomFile(dr, gUsr.RefID, cdp)
                                     Dim loadErr As String = ""
                                     If Not cf.loadColumns(loadErr) Then

@@ -9,44 +9,22 @@ Imports SharedObjects
 Imports System.ComponentModel
 Imports System.IO
 
-Namespace Global.Telmevia
+Namespace Global.Caliber
 Partial Public Class frmMain
     Inherits DevExpress.XtraEditors.XtraForm
 
 #Region " Form and Global Variables "
 
-    Dim mBAnkType As AlmeVo.Enums.BankFormatTypes
 
-    ''' <summary>
-    ''' DoWork reads these fields, so they must all be set before bwACH is started.
-    ''' </summary>
-    Private mACHErrorMessage As String
-    Private mACHError As Boolean
-    Private mACHFP As String
-    Private mACHDS As DataSet
-    Private mACHBank As Common_Objects.Bank
-    Private mACHEndDate As Date
-    Private mACHDesc As String
-    Private mACHEffectiveDate As Date
-    Private mACHConnString As String
-    Private mACHURL As String
-    Private mACHConnType As AlmeVo.Enums.ConnectionTypes
-    Private mACHInputFilePath As String  ' input file path passed to the ACH file generation
 
-    Private WithEvents fACHStatus As Common_Objects.frmStatus
 
-    Private WithEvents mToolbox As frmToolboxMenu
     Public ReadOnly Property ToolboxMenu As frmToolboxMenu
         Get
             Return mToolbox
         End Get
     End Property
 
-    Private mbToolboxLoading As Boolean
 
-    Friend WithEvents bwACH As BackgroundWorker
-    Friend WithEvents ManageCustomFieldCodesToolStripMenuItem As DJBarButtonItem
-    Friend WithEvents RunReportToolStripMenuItem As DJBarButtonItem
 #End Region
 
 #Region " Operational Prodessing "
@@ -417,8 +395,8 @@ Partial Public Class frmMain
         ' Both items need resale documents turned on, a non-Express install and their own role
         ' property. This is checked again each time the menu opens, so settings and role changes
         ' apply without a restart.
-        ManageCustomFieldCodesToolStripMenuItem.Enabled = Globals.gMgmtCO.UseResaleDocs And Not Globals.gTelmeviaExpress And SharedObjects.Globals.gUsr.CheckRoleProperty("Manage Custom Field Codes")
-        RunReportToolStripMenuItem.Enabled = Globals.gMgmtCO.UseResaleDocs And Not Globals.gTelmeviaExpress And SharedObjects.Globals.gUsr.CheckRoleProperty("Run Escrow Documents Report")
+        ManageCustomFieldCodesToolStripMenuItem.Enabled = Globals.gMgmtCO.UseResaleDocs And Not Globals.gCaliberExpress And SharedObjects.Globals.gUsr.CheckRoleProperty("Manage Custom Field Codes")
+        RunReportToolStripMenuItem.Enabled = Globals.gMgmtCO.UseResaleDocs And Not Globals.gCaliberExpress And SharedObjects.Globals.gUsr.CheckRoleProperty("Run Escrow Documents Report")
     End Sub
 
 #Region "Form Toolbox"
@@ -519,7 +497,6 @@ Partial Public Class frmMain
 
 #Region "Convert Templates"
 
-    Private WithEvents bwConvertTemplates As BackgroundWorker
 
     Private Sub bwConvertTemplates_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bwConvertTemplates.DoWork
         Dim sMessage As String = ""
@@ -560,11 +537,11 @@ Partial Public Class frmMain
 
 #Region "Styles"
 
-    Private Sub frmMain_SystemColorsChanged(sender As Object, e As System.EventArgs)
+    Private Sub frmMain_SystemColorsChanged(sender As Object, e As System.EventArgs) Handles Me.SystemColorsChanged
 
     End Sub
 
-    Private Sub frmMain_StyleChanged(sender As Object, e As EventArgs)
+    Private Sub frmMain_StyleChanged(sender As Object, e As EventArgs) Handles Me.StyleChanged
 
     End Sub
 
@@ -574,8 +551,6 @@ Partial Public Class frmMain
 
 #Region " Functions "
 
-    Private count As Integer
-    Private c As Integer
 
     Private Sub ConvertTemplatesStatusChanged(ByVal count As Integer, ByVal total As Integer)
         ' The parameter count hides the field of the same name. For example, 5 of 20 gives 500 /

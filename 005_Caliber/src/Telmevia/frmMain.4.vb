@@ -7,22 +7,11 @@ Imports Common_Objects
 Imports SharedObjects
 Imports ThirdPartyPrinting
 
-Namespace Global.Telmevia
+Namespace Global.Caliber
 Partial Public Class frmMain
     Inherits DevExpress.XtraEditors.XtraForm
 
-    Private mValidationErMsg As String
-    Private mValidationfpSTOP As String
-    Private mValidationResult As Boolean
 
-    Friend WithEvents LoginToolStripMenuItem As DJBarButtonItem
-    Friend WithEvents mniArchitecturalViewer As DJBarButtonItem
-    Friend WithEvents mniDelinquencyToolbox As DJBarButtonItem
-    Friend WithEvents GroupLockboxSettingsToolStripMenuItem As DJBarButtonItem
-    Friend WithEvents mniDelinquency As DJBarSubItem
-    Friend WithEvents ImportIColligoChargesToolStripMenuItem As DJBarButtonItem
-    Friend WithEvents DepositSlipsToolStripMenuItem As DJBarButtonItem
-    Friend WithEvents TestToolStripMenuItem1 As DJBarButtonItem
 
     ''' <summary>
     ''' Runs on the worker thread and reads only the mValidation fields, so set them all before
@@ -226,7 +215,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub frmMain_LostFocus(sender As Object, e As EventArgs)
+    Private Sub frmMain_LostFocus(sender As Object, e As EventArgs) Handles Me.LostFocus
         HideAdvancedSearchResultsWindow()
     End Sub
 
@@ -310,7 +299,7 @@ Partial Public Class frmMain
     ''' with months stepping by one quarter from a fixed anchor. From month 11 the months are 2, 5,
     ''' 8, 11 and so on.
     ''' </summary>
-    Private Sub TelmeviaUpdateScheduleToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles TelmeviaUpdateScheduleToolStripMenuItem.ItemClick
+    Private Sub TelmeviaUpdateScheduleToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles CaliberUpdateScheduleToolStripMenuItem.ItemClick
         Dim tmpOutput As String = ""
         Dim numberOfDates As Integer = 0
         Dim intervalForDate As DateInterval = DateInterval.Quarter
@@ -398,7 +387,7 @@ Partial Public Class frmMain
     Private Sub AddToLog(msg As String, lent As Enums.LogEntryTypes, Optional ByVal clientName As String = "")
     End Sub
 
-    Private Sub frmMain_MinimumSizeChanged(sender As Object, e As EventArgs)
+    Private Sub frmMain_MinimumSizeChanged(sender As Object, e As EventArgs) Handles Me.MinimumSizeChanged
     End Sub
 
 #Region "Formatting"

@@ -18,7 +18,7 @@ Imports APVBCheckPrinting
 Imports Serilog
 Imports System.Linq
 
-Namespace Global.Telmevia
+Namespace Global.Caliber
 Partial Public Class frmMain
     Inherits DevExpress.XtraEditors.XtraForm
 
@@ -122,7 +122,7 @@ Partial Public Class frmMain
         mniBlueprint.DownChanged,
         mniMetropolis_Dark.DownChanged,
         mniMetropolis.DownChanged,
-        bbiTelmeviaDefaultTheme.DownChanged,
+        bbiCaliberDefaultTheme.DownChanged,
         tsbMoneyTwins.DownChanged
         Try
             ' DownChanged fires for the item that goes down and for the one that comes up in the
@@ -137,9 +137,6 @@ Partial Public Class frmMain
 
     Private Sub BackgroundWorker4_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker4.DoWork
 
-    End Sub
-
-    Private Sub ToolStripMenuItem1_Click(sender As Object, e As ItemClickEventArgs) Handles PhoneEmailOptionsStripMenuItem.ItemClick
     End Sub
 
     Private Sub ClearDXGridEditColumnSettings()
@@ -382,7 +379,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub AdminMenuPopup_BeforePopup(sender As Object, e As ComponentModel.CancelEventArgs) Handles AdminMenuPopup.BeforePopup
+    Private Sub AdminMenuPopup_BeforePopup(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles AdminMenuPopup.BeforePopup
 
         Dim s = obs.CommonFunctions.GetSetting("email_bounce_report")
         If Not String.IsNullOrEmpty(s) Then
@@ -405,7 +402,7 @@ Partial Public Class frmMain
         'Based on the setting that determines whether to use the new process, open 0 and call new process 
         If Not DT.UseNewAPProcess Then
             'Try to open new invoice entry at index 0 of the loaded clients collection
-            fInvEntry = New AP___Invoice_Entry.frmInvoiceEntry(frmInvoiceEntry.EntryType.Invoice, 0, 0, gUsr, False, Nothing)
+            fInvEntry = New AP___Invoice_Entry.frmInvoiceEntry(AP___Invoice_Entry.frmInvoiceEntry.EntryType.Invoice, 0, 0, gUsr, False, Nothing)
 
             fMain.fInvEntry.Show()
             fMain.fInvEntry.BringToFront()
@@ -540,7 +537,7 @@ Partial Public Class frmMain
         ' passes through as is.
         Dim _eBasis As AlmeVo.Enums.AccountingBasis = CType(iAPBasis, AlmeVo.Enums.AccountingBasis)
 
-        Dim f As New Global.AP.frmReason(Global.AP.frmReason.ReasonCodes.Void_New_Entry, _eBasis)
+        Dim f As New APVBCheckPrinting.frmReason(APVBCheckPrinting.frmReason.ReasonCodes.Void_New_Entry, _eBasis)
         iDialogResult = f.ShowDialog()
         ' The date and reason are copied even when the dialog is cancelled. Callers must check
         ' iDialogResult before using them.
@@ -552,7 +549,7 @@ Partial Public Class frmMain
         'Based on the setting that determines whether to use the new process, open 0 and call new process 
         If Not DT.UseNewAPProcess Then
             'Try to open new invoice entry at index 0 or the loaded clients collection
-            fInvEntry = New AP___Invoice_Entry.frmInvoiceEntry(frmInvoiceEntry.EntryType.Invoice, 0, 0, gUsr, False, Nothing)
+            fInvEntry = New AP___Invoice_Entry.frmInvoiceEntry(AP___Invoice_Entry.frmInvoiceEntry.EntryType.Invoice, 0, 0, gUsr, False, Nothing)
 
             fMain.fInvEntry.Show()
             fMain.fInvEntry.BringToFront()

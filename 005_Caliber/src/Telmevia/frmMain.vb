@@ -8,36 +8,20 @@ Imports AlmeVo
 Imports SharedObjects
 Imports Common_Objects
 Imports Alerts
-Imports TelmeviaData
+Imports CaliberData
 Imports APApplicationLayer.APConfiguration
 Imports APApplicationLayer.APConfiguration.API
 Imports DevExpress.XtraEditors
-Imports Telmevia.APForms
+Imports APForms
 Imports DevExpress.XtraBars
 
-Namespace Global.Telmevia
+Namespace Global.Caliber
 Partial Public Class frmMain
     Inherits DevExpress.XtraEditors.XtraForm
 
 #Region "DECLARATIONS"
-    Private cp As TelmeviaData.ConnectionParameters
     Private frmReports As EmailFormsLibrary.Forms.frmEmailReports
-    Private WithEvents mAdmin As ucAdmin
 
-    Friend WithEvents InvoicesToolStripMenuItem As DJBarButtonItem
-    Friend WithEvents MaintenanceIssuesToolStripMenuItem As DJBarButtonItem
-    Friend WithEvents ViolationsToolStripMenuItem As DJBarButtonItem
-    Friend WithEvents VendorsToolStripMenuItem2 As DJBarButtonItem
-    Friend WithEvents CCRsToolStripMenuItem As DJBarButtonItem
-    Friend WithEvents KnowledgeBaseSettingsToolStripMenuItem As DJBarButtonItem
-    Friend WithEvents ReportingToolStripMenuItem2 As DJBarButtonItem
-    Friend WithEvents mniReserveAssetManagement As DJBarButtonItem
-    Friend WithEvents VendorsToolStripMenuItem3 As DJBarButtonItem
-    Friend WithEvents CommonAreasToolStripMenuItem As DJBarButtonItem
-    Friend WithEvents ContactListToolStripMenuItem As DJBarButtonItem
-    Friend WithEvents OwnerAccountsToolStripMenuItem As DJBarButtonItem
-    Friend WithEvents UnitDetailsToolStripMenuItem As DJBarButtonItem
-    Friend WithEvents APAutomationBarButtonItem As DevExpress.XtraBars.BarButtonItem
 #End Region
 
 #Region "MENU'S AND TOOLBARS"
@@ -239,7 +223,7 @@ Partial Public Class frmMain
         OwnerAccountsToolStripMenuItem.Text = "Owner Accounts"
 
         ' The client check comes first because there may be no current client selected.
-        If Not gCore.CurrentClient Is Nothing AndAlso gCore.CurrentClient.MainModule = Enums.TelmeviaMainModules.ResidentialProperty Then
+        If Not gCore.CurrentClient Is Nothing AndAlso gCore.CurrentClient.MainModule = Enums.CaliberMainModules.ResidentialProperty Then
             OwnerAccountsToolStripMenuItem.Text = "Tenant Accounts"
         End If
 
@@ -305,7 +289,7 @@ Partial Public Class frmMain
             Dim sMsg As String = ""
             DT.GetSettingValue("LoadLegacyBudget", sValue, sMsg)
 
-            Dim frmB As New Telmevia.Budgeting.frmBudgeting(DT.URL, DT.ConnectionString, DT.ConnectionType, Me.Size, Me.Location, gMgmtCO, gCore, SharedObjects.Globals.gUsr)
+            Dim frmB As New Global.Budgeting.frmBudgeting(DT.URL, DT.ConnectionString, DT.ConnectionType, Me.Size, Me.Location, gMgmtCO, gCore, SharedObjects.Globals.gUsr)
             frmB.ShowDialog()
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
@@ -451,7 +435,7 @@ Partial Public Class frmMain
                         ' The entered code must match the first five characters, lowercased, of a
                         ' value built from today's date. A code therefore only matches on the
                         ' local date it was computed for.
-                        Dim srKey As String = FUNCTIONS.ENCRYPT64(-1 & Today.ToString)
+                        Dim srKey As String = SharedObjects.Functions.ENCRYPT64(-1 & Today.ToString)
                         If activationCode.Value <> srKey.ToLower.Substring(0, 5) Then
                             MsgBox("The authorization code you provided is invalid.  Please try again or contact Telmevia Software at (555) 555-0100 for assistance.", MsgBoxStyle.Exclamation, "Authorization Failed")
                             Exit Sub
@@ -501,7 +485,6 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private WithEvents bwArchive As BackgroundWorker
 
     Private Sub bwArchive_DoWork(sender As Object, e As DoWorkEventArgs) Handles bwArchive.DoWork
         Dim sMsg = ""

@@ -5,9 +5,9 @@ Imports AlmeVo.Enums, AlmeVo.Globals, AlmeVo.frmBaseDialog
 Imports AlmeVo.xDateFunctions, AlmeVo.DateFunctions, AlmeVo.CryptoFunctions, AlmeVo.xStringFunctions, AlmeVo.xNullFunctions, AlmeVo.StringFunctions
 Imports CommonObjects.Common
 Imports Common_Objects
-Imports TelmeviaData
+Imports CaliberData
 Imports DevExpress.XtraEditors.Controls
-Namespace Global.Telmevia
+Namespace Global.Caliber
 
 Partial Public Class frmManagementCompanySettings
 	Inherits DevExpress.XtraEditors.XtraForm
@@ -93,8 +93,8 @@ Partial Public Class frmManagementCompanySettings
 			.UseSuffix = chkUseSuffix.Checked
 			.AchStatementNote = txtACHNote.Text.Trim()
 			.EnableCentralDisbursing = chkCentralDisbursing.Checked
-			' The portal flag can never be saved as on while gTelmeviaExpress is set.
-			.UseTelmeviaWeb2 = chkTelmeviaWeb.Checked And Not gTelmeviaExpress
+			' The portal flag can never be saved as on while gCaliberExpress is set.
+			.UseCaliberWeb2 = chkCaliberWeb.Checked And Not gCaliberExpress
 			.EnableThirdPartyVendorPayments1 = chkEnableThirdParty1.Checked
 			.EnableDelinquencyInterest = chkAllowDelinquencyInterest.Checked
 			.TrackVendorInsurance = chkTrackVendorInsurance.Checked
@@ -333,10 +333,10 @@ Partial Public Class frmManagementCompanySettings
 		' bIsLoading keeps the prompt from appearing while the form is being filled. Unchecking
 		' after a "No" raises this event again, but the box is then unchecked, so no prompt
 		' appears.
-		If chkTelmeviaWeb.Checked And Not bIsLoading Then
+		If chkCaliberWeb.Checked And Not bIsLoading Then
 			If MsgBox("Checking this checkbox will activate Telmevia Portal and activate those areas within Telmevia that will enable you to configure which Clients you want to have use Telmevia Portal. While checking this checkbox in itself doesn't trigger monthly billing, it will enable users with Administrator privileges to select which clients will use Telmevia Portal, which will trigger monthly billing." & vbCrLf & vbCrLf &
 				"Are you sure you want to activate Telmevia Portal?", vbYesNo + vbQuestion, "Confirm Telmevia Portal Activation") = vbNo Then
-				chkTelmeviaWeb.Checked = False
+				chkCaliberWeb.Checked = False
 			End If
 		End If
 	End Sub

@@ -11,31 +11,12 @@ Imports DevExpress.XtraGrid.Views.Grid
 Imports DevExpress.XtraGrid.Columns
 
 
-Namespace Global.Telmevia
 Partial Public Class frmRentalUnitTransactionAccount
     Inherits DevExpress.XtraEditors.XtraForm
 
-    Private mCurUnitAccount As UnitAccount
-    Private mCurUnitTransactionAccount As TransactionAccount
 
-    Private mPriContact As CommonClasses.Contact
 
-    Private lRect As Rectangle
-    Private rRect As Rectangle
-    Private bReadOnly As Boolean
 
-    Friend WithEvents ViewDetailsToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents AddNewEntryToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents EditEntryToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents ReverseEntryToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents RefundToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents gvmain As DevExpress.XtraGrid.Views.Grid.GridView
-    Private WithEvents pnlLeft As DevExpress.XtraEditors.PanelControl
-    Friend WithEvents tsbView As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents tsbNew As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents tsbEdit As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents tsbReverse As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents tsbRefund As DevExpress.XtraBars.BarButtonItem
 
     Private Sub dgMain_SelectionChanged(sender As Object, e As DevExpress.Data.SelectionChangedEventArgs) Handles gvmain.SelectionChanged
         ' The method is looked up by name and parameter types for the timing log, so renaming this
@@ -338,4 +319,3 @@ Partial Public Class frmRentalUnitTransactionAccount
     End Sub
 
 End Class
-End Namespace

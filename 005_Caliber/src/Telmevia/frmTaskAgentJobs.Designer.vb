@@ -273,7 +273,7 @@ Partial Class frmTaskAgentJobs
         'tsbNew
         '
         Me.tsbNew.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.tsbNew.Image = My.Resources.Resources.AddItem_16x16
+        Me.tsbNew.Image = Global.Caliber.My.Resources.Resources.AddItem_16x16
         Me.tsbNew.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.tsbNew.Name = "tsbNew"
         Me.tsbNew.Size = New System.Drawing.Size(23, 22)
@@ -282,7 +282,7 @@ Partial Class frmTaskAgentJobs
         'tsbEdit
         '
         Me.tsbEdit.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.tsbEdit.Image = My.Resources.Resources.Edit_16x16
+        Me.tsbEdit.Image = Global.Caliber.My.Resources.Resources.Edit_16x16
         Me.tsbEdit.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.tsbEdit.Name = "tsbEdit"
         Me.tsbEdit.Size = New System.Drawing.Size(23, 22)
@@ -291,7 +291,7 @@ Partial Class frmTaskAgentJobs
         'tsbDelete
         '
         Me.tsbDelete.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.tsbDelete.Image = My.Resources.Resources.Delete_16x16
+        Me.tsbDelete.Image = Global.Caliber.My.Resources.Resources.Delete_16x16
         Me.tsbDelete.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.tsbDelete.Name = "tsbDelete"
         Me.tsbDelete.Size = New System.Drawing.Size(23, 22)
@@ -305,7 +305,7 @@ Partial Class frmTaskAgentJobs
         'tsbResetTask
         '
         Me.tsbResetTask.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.tsbResetTask.Image = My.Resources.Resources.DoubleNext_16x16
+        Me.tsbResetTask.Image = Global.Caliber.My.Resources.Resources.DoubleNext_16x16
         Me.tsbResetTask.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.tsbResetTask.Name = "tsbResetTask"
         Me.tsbResetTask.Size = New System.Drawing.Size(23, 22)

@@ -1,6 +1,6 @@
 Imports Caliber
-Imports Telmevia.TaskAgent
-Imports Telmevia.TaskAgent.Models
+Imports Caliber.TaskAgent
+Imports Caliber.TaskAgent.Models
 Imports Common_Objects
 Imports DevExpress.Data
 Imports DevExpress.LookAndFeel
@@ -29,7 +29,7 @@ Public Class frmTaskAgentJobs
 #Region "Fields"
 
     Private ReadOnly _taskAgentId As Integer
-    Private _taskAgent As Telmevia.TaskAgent.TaskAgentClient
+    Private _taskAgent As Caliber.TaskAgent.TaskAgentClient
     Private _jobHistories As Dictionary(Of Integer, List(Of JobHistoryItem))
     Private _successRates As Dictionary(Of Integer, Object)
 
@@ -55,7 +55,7 @@ Public Class frmTaskAgentJobs
 
             ' Every service call in this form goes through this client, built from the partner's
             ' BaseUrl and Token.
-            Me._taskAgent = New Telmevia.TaskAgent.TaskAgentClient(integrationPartner.BaseUrl, integrationPartner.Token)
+            Me._taskAgent = New Caliber.TaskAgent.TaskAgentClient(integrationPartner.BaseUrl, integrationPartner.Token)
             Me._successRates = New Dictionary(Of Integer, Object)
         Catch ex As System.Exception
             DevExpress.XtraEditors.XtraMessageBox.Show(ex.Message, "Error Loading Jobs",
@@ -317,7 +317,7 @@ Public Class frmTaskAgentJobs
         ' focus moves later.
         item.Tag = job
         item.Enabled = job.AllowRunImmediately
-        item.ImageOptions.Image = My.Resources.DoubleNext_16x16
+        item.ImageOptions.Image = Global.Caliber.My.Resources.DoubleNext_16x16
         Return item
     End Function
 
@@ -326,7 +326,7 @@ Public Class frmTaskAgentJobs
         Dim job As ScheduledJob = CType(view.GetRow(rowHandle), ScheduledJob)
         item.Tag = job
         item.Enabled = True
-        item.ImageOptions.Image = My.Resources.Edit_16x16
+        item.ImageOptions.Image = Global.Caliber.My.Resources.Edit_16x16
         Return item
     End Function
 
@@ -335,7 +335,7 @@ Public Class frmTaskAgentJobs
         Dim job As ScheduledJob = CType(view.GetRow(rowHandle), ScheduledJob)
         item.Tag = job
         item.Enabled = True
-        item.ImageOptions.Image = My.Resources.Delete_16x16
+        item.ImageOptions.Image = Global.Caliber.My.Resources.Delete_16x16
         Return item
     End Function
 
@@ -502,8 +502,8 @@ Public Class frmTaskAgentJobs
     Private Function GetScheduledJobs() As List(Of Models.ScheduledJob)
         ' Get the list of tasks from the service 
         ' Retrieve the tasks configured for this customer 
-        Dim mgmtCO = CommonFunctions.GetMgmtCoSetting(Globals.DT)
-        Dim jobs As List(Of Telmevia.TaskAgent.Models.ScheduledJob) = Me._taskAgent.GetScheduledJobs(mgmtCO.CustomerId)
+        Dim mgmtCO = CommonFunctions.GetMgmtCoSetting(Caliber.Globals.DT)
+        Dim jobs As List(Of Caliber.TaskAgent.Models.ScheduledJob) = Me._taskAgent.GetScheduledJobs(mgmtCO.CustomerId)
 
         Return jobs.Where(Function(x) x.IsDeleted = False).ToList()
     End Function

@@ -8,32 +8,10 @@ Imports Telmevia.AP.BLL
 Imports AlmeVo
 Imports SharedObjects
 
-Namespace Global.Telmevia
+Namespace Global.Caliber
 Partial Public Class frmTransactionAccount
     Inherits DevExpress.XtraEditors.XtraForm
     Implements ITransactionAccountView
-
-    Private mCurUnitAccount As Common_Objects.UnitAccount
-    Private mCurUnitTransactionAccount As Common_Objects.TransactionAccount
-    Private mPriContact As CommonClasses.Contact
-
-
-    Private lRect As System.Drawing.Rectangle
-    Private rRect As System.Drawing.Rectangle
-    Private bReadOnly As Boolean
-
-    Friend WithEvents ViewDetailsToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents AddNewEntryToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents EditEntryToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents ReverseEntryToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents RefundToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents gvmain As DevExpress.XtraGrid.Views.Grid.GridView
-    Private WithEvents pnlLeft As DevExpress.XtraEditors.PanelControl
-    Friend WithEvents tsbView As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents tsbNew As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents tsbEdit As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents tsbReverse As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents tsbRefund As DevExpress.XtraBars.BarButtonItem
 
     ' Handle the selection change for the ART grid
     Private Sub dgMain_SelectionChanged(sender As Object, e As DevExpress.Data.SelectionChangedEventArgs) Handles gvmain.SelectionChanged

@@ -2,7 +2,7 @@ Imports Caliber
 Imports System.ComponentModel
 Imports System.IO
 Imports CommonClasses
-Imports TelmeviaData
+Imports CaliberData
 Imports DevExpress.Utils
 Imports DevExpress.XtraEditors
 Imports DevExpress.XtraEditors.Repository
@@ -11,7 +11,7 @@ Imports AlmeVo
 Imports AlmeVo.Enums
 Imports SharedObjects
 
-Namespace Global.Telmevia
+Namespace Global.Caliber
 
 Partial Public Class ucDXContact
     Inherits DevExpress.XtraEditors.XtraUserControl
@@ -33,6 +33,22 @@ Partial Public Class ucDXContact
                     ' name.
                     Case MsgBoxResult.No
                         txtUserID2.Text = ""
+                End Select
+            End If
+        End If
+    End Sub
+    ''' <summary>
+    ''' The same check for the first username (field 0), against the stored Username1.
+    ''' </summary>
+    Private Sub txtOwnerUserID_Leave(sender As Object, e As EventArgs) Handles txtOwnerUserID.Leave
+        Dim sNewUsername As String = ""
+        If txtOwnerUserID.Text <> _Contact.Username1 Then
+            If Not (Functions.ValidateUsernameUniqueness(0, _Contact.ContactID, txtOwnerUserID.Text, sNewUsername)) Then
+                Select Case MsgBox("The username '" + txtOwnerUserID.Text + "' is already in use. '" + sNewUsername + "' is a suggested alternative." + vbNewLine + vbNewLine + "Would you like to use this username ('" + sNewUsername + "') instead?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Duplicate Username")
+                    Case MsgBoxResult.Yes
+                        txtOwnerUserID.Text = sNewUsername
+                    Case MsgBoxResult.No
+                        txtOwnerUserID.Text = ""
                 End Select
             End If
         End If

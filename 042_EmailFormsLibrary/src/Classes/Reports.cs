@@ -6,7 +6,7 @@ using System.Text;
 using System.Windows.Forms;
 using DevExpress.XtraGrid.Columns;
 using EmailLibrary;
-using AlmeVo.Enums;
+using static AlmeVo.Enums;
 using Newtonsoft.Json;
 using ReportGenUtility;
 using SendGridLibraryStandard;

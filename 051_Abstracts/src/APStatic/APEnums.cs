@@ -194,7 +194,25 @@ namespace APStatic.Enums
             Reject = Rejected,
             VoidInvoice = Void,
             Override = Overridden,
-            Create = Created
+            Create = Created,
+            // Names the 005 (Caliber) files use.
+            ReadyToPayStage = READY_TO_PAY,
+            NoAction = DEFAULT,
+            AutoReadyToPay = 181,
+            GeneralLedgerEntries = 182,
+            SecondaryCertify = 183,
+            // Names the program (005) uses: the same as a member above, or one no member above stands for.
+            Receive = RECEIVED_TO_ROUTE,
+            RTP = READY_TO_PAY,
+            Verify = VALIDATED,
+            ReadyToPayAutomaticViaQueue = 184,
+            // The actions the memorized invoices form (005 frmMemorizedInvoices) records.
+            None = DEFAULT,
+            ApproveInvoice = APROVED_PROCESS,
+            ManagerApproval = 185,
+            BoardApproval = 186,
+            AutoCheckCreated = 187,
+            ReAssigned = 188,
         }
 
         /// <summary>The kind of a workflow stage (the step an invoice passes).</summary>
@@ -254,7 +272,30 @@ namespace APStatic.Enums
             // names the billing files (029) use for the approval stages
             ApApproved = APApproveable,
             ManagerApproved = MgrApproveable,
-            BoardApproved = BoardApproveable
+            BoardApproved = BoardApproveable,
+            // Names the 005 (Caliber) files use.
+            ReceivedStage = Received,
+            ValidatedStage = Validated,
+            APPostedStage = PostedToGL,
+            APApprovedStage = APApproveable,
+            MgrApprovedStage = MgrApproveable,
+            BoardApprovedStage = BoardApproveable,
+            // Names the program (005) uses: the same as a member above, or one no member above stands for.
+            Verified = Validated,
+            Posted = PostedToGL,
+            ReadyToApprove = APApproveable,
+            ReadyToSchedule = 40,
+            ReadyToOrder = 41,
+            // Names the 005 (Caliber) files use.
+            Certification = Validated,
+            SecondaryCertification = PostedToGL,
+            Receival = Received,
+            PrimaryApproval = APApproveable,
+            SecondaryApproval = MgrApproveable,
+            TertiaryApproval = BoardApproveable,
+            ReadytoPayApproral = ReadyToPay,
+            // The stage the memorized invoices form (005 frmMemorizedInvoices) waits on before posting.
+            Ready_to_Post = PostedToGL,
         }
 
         /// <summary>How a stage stands in a process.</summary>
@@ -337,5 +378,18 @@ namespace APStatic.Enums
             /// <summary>To be determined (a scheduled payment).</summary>
             public const AlmeVo.Enums.PaymentTypes Unspecified = AlmeVo.Enums.PaymentTypes.TBD;
         }
+    }
+
+    /// <summary>
+    /// The payment methods the invoice entry form (077) names, as AlmeVo.Enums.PaymentTypes values:
+    /// a printed check, an electronic (ACH) file, a payment scheduled for the due date (TBD) and an
+    /// advance (API) payment.
+    /// </summary>
+    public static class PaymentType
+    {
+        public const AlmeVo.Enums.PaymentTypes Check = AlmeVo.Enums.PaymentTypes.Check;
+        public const AlmeVo.Enums.PaymentTypes ElectronicFile = AlmeVo.Enums.PaymentTypes.ACH;
+        public const AlmeVo.Enums.PaymentTypes Pay_when_due = AlmeVo.Enums.PaymentTypes.TBD;
+        public const AlmeVo.Enums.PaymentTypes Prepayment_or_PO_payment = AlmeVo.Enums.PaymentTypes.API;
     }
 }

@@ -20,6 +20,8 @@ namespace Abstracts.General
         public int BankID { get; set; }
         public bool UseAdvancedIntegration { get; set; }
         public bool IsBudgeted { get; set; }
+        /// <summary>The payment type a payment account pays by (0: not given).</summary>
+        public int PaymentTypeID { get; set; }
         /// <summary>
         /// For example, AccountID 5, number "1000" and name "Cash" give "1000 - Cash". An AccountID
         /// of zero or less gives an empty string.

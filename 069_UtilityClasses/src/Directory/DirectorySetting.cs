@@ -20,7 +20,10 @@ namespace UtilityClasses.Directory
         /// <summary>
         /// Value 1 marks settings stored for one client, identified by ClientID.
         /// </summary>
-        ClientMaster = 1
+        ClientMaster = 1,
+        // Names the 005 (Caliber) forms pass: the client's own settings, and the signed-in user's.
+        Client = ClientMaster,
+        LoginLevel = 2
     }
 
     /// <summary>

@@ -14,7 +14,6 @@ using DevExpress.XtraLayout;
 using static AlmeVo.Enums;
 using System.Windows.Forms;
 using Caliber.Exceptions;
-using AlmeVo.Enums.PathEnums;
 using System.Media;
 using EmailFormsLibrary.Forms;
 using Caliber.Desktop.Controls;

@@ -12,7 +12,6 @@ using DevExpress.XtraEditors;
 using KeyPressEventArgs = System.Windows.Forms.KeyPressEventArgs;
 using DevExpress.XtraGrid.Views.Grid;
 using DevExpress.XtraGrid;
-using DevExpress.Utils.Extensions;
 using Abstracts;
 using APStatic;
 using APEmptyClasses;

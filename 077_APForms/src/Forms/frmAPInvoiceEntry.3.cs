@@ -24,6 +24,7 @@ using APEmptyClasses.Functions;
 using Caliber.Desktop.Controls.Classes;
 using DevExpress.XtraSplashScreen;
 using SharedObjects;
+using Functions = ErrorReporting.Functions;
 using APStatic;
 using static APForms.UserControls.ucInvoiceInfo;
 using static APForms.UserControls.ucInvoiceWorkflowContainer;

@@ -9,7 +9,6 @@ using DevExpress.XtraEditors.Repository;
 using DevExpress.XtraGrid.Views.Grid;
 using ErrorReporting;
 using static AlmeVo.Enums;
-using AlmeVo.Functions.IO;
 using LoggingService;
 using System;
 using System.Collections.Generic;

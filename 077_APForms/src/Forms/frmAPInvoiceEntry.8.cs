@@ -8,7 +8,6 @@ using System.Windows.Forms;
 using LoggingService;
 using DevExpress.XtraEditors;
 using Caliber.Desktop.Controls.DX;
-using DevExpress.XtraEditors.DXErrorProvider;
 using DevExpress.Utils;
 using DevExpress.XtraLayout;
 using DevExpress.XtraBars;
@@ -497,7 +496,7 @@ namespace APForms.Forms
 
                 // These connection details are built from the invoice entry's AP connection and
                 // passed to both the beta check and the email form.
-                CaliberData.ConnectionParameters parms = new CaliberData.ConnectionParameters((_invoiceEntry.APConn).ConnectionString, (_invoiceEntry.APConn).WebServiceUrl, (AlmeVo.Enums.ConnectionTypes)(_invoiceEntry.APConn).ConnectionType, (_invoiceEntry.APConn).UserID);
+                CaliberData.ConnectionParameters parms = new CaliberData.ConnectionParameters((_invoiceEntry.APConn).ConnectionString, (_invoiceEntry.APConn).WebServiceUrl, (AlmeVo.Enums.ConnectionTypes)(_invoiceEntry.APConn).ConnectionType, new SharedObjects.Usr((_invoiceEntry.APConn).UserID, 0, "", ""));
                 bool betaVersion = EmailLibrary.Email.IsEmailBeta(parms);
                 bool useDefaultEmail = _invoiceEntry.DoesUserUseDefaultEmailClient(hlpr);
 

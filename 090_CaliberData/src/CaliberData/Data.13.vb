@@ -212,6 +212,18 @@ Namespace CaliberData
             End Try
         End Function
 
+        ''' <summary>SetSetting for callers that do not read the reason a save failed.</summary>
+        Public Function SetSetting(ByVal sName As String, ByVal sVal As String) As Boolean
+            Dim erMsg As String = ""
+            Return SetSetting(sName, sVal, erMsg)
+        End Function
+
+        ''' <summary>GetSettingValue for callers that do not read the reason a read failed.</summary>
+        Public Function GetSettingValue(ByVal sName As String, ByRef sVal As String) As Boolean
+            Dim erMsg As String = ""
+            Return GetSettingValue(sName, sVal, erMsg)
+        End Function
+
         ' Setting names meant to be marked for deletion upon release of the updated application
         ' can go here.
         Public Function SetKillSetting(ByRef erMsg As String) As Boolean

@@ -87,6 +87,10 @@ Namespace CaliberData
             End Get
         End Property
 
+        ''' <summary>The security service the main window hands on to Common_Objects.Globals after
+        ''' login. This data layer holds none, so it is Nothing until one is set.</summary>
+        Public Property SecurityService As Object
+
         Public ReadOnly Property IsValidConnectionString() As Boolean
             Get
                 Return mSettings.IsValidConnectionString

@@ -460,6 +460,16 @@ Partial Public Class Data
 
 #End Region
 
+    ' 005's callers leave out the trailing out-parameter that they don't read.
+    Public Function Delete(sql As String, ByRef erMsg As String) As Boolean
+        Dim count As Integer
+        Return Delete(sql, erMsg, count)
+    End Function
+
+    Public Function SelectScalarString(sql As String, ByRef Scal As String) As Boolean
+        Dim erMsg As String = ""
+        Return SelectScalarString(sql, Scal, erMsg)
+    End Function
 
 End Class
 End Namespace

@@ -28,6 +28,35 @@ Public Class GeneralLedgerEntry
         ' Sources the BelteLin (070) files post under: AP checks and the automated AR process.
         APCheck = ACPayments + 1
         ARProcess = ACPayments + 2
+    ' Names the 005 (Caliber) files use.
+    ARReversal = 8
+    GLReconciliation = 9
+    ManualGLEntry = 10
+    System = 11
+        ' Names the 005 (Caliber) files use.
+        AccountsReceivable = AR
+        ARPayment = ARProcess + 1
+        ARSystem = ARProcess + 2
+        Architectural = ARProcess + 3
+        BankTransfer = ARProcess + 4
+        Manual = ARProcess + 5
+        None = ARProcess + 6
+        PostFlags = ARProcess + 7
+        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
+        APPayments = APCheck
+        BasicEntry = GL
+        Standard = GL
+        ' Names the 005 (Caliber) files use.
+        CentralDisbursing = 18
+        ' The names the 005 journal entry, deposit and billing forms use.
+        Accounting = GL
+        JournalEntry = ManualGLEntry
+        Misc = GL
+        OtherDeposit = OtherDep
+        ' Names the GL viewer (005) shows sources under.
+        DepEntry = DepositEntry
+        Reversal = 21
+        cdAR = 22 ' central disbursing's AR entries
     End Enum
 
     Private mGLID As Integer

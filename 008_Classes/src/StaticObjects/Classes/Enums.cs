@@ -12,7 +12,9 @@ namespace StaticObjects.Classes
             AlertOffCount,
             ARBasisMismatchOnApplication,
             /// <summary>A diagnostic line (Common_Objects writes the resolved settings path).</summary>
-            Debug
+            Debug,
+            /// <summary>An error the main window (005 frmMain) writes for the event log.</summary>
+            EventLog
         }
     }
 }

@@ -1,10 +1,10 @@
 Imports CommonClasses
 Imports AlmeVo
-Imports TelmeviaData
+Imports CaliberData
 Imports SharedObjects
 Imports System.Math
 
-Namespace Telmevia.CustomReports.Keys
+Namespace Caliber.CustomReports.Keys
 ''' <summary>
 ''' Builds the Resident/Staff Requests page as one HTML string in mHTML. It expects a "Data" table
 ''' with one row per month and RowType, and a "YTDData" table with one row per RowType. The columns

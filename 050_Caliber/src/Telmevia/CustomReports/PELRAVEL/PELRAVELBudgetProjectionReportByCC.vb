@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-Imports TelmeviaData
+Imports CaliberData
 Imports CommonClasses
 Imports CommonObjects
 Imports AlmeVo
@@ -7,7 +7,7 @@ Imports AlmeVo.xNullFunctions
 Imports AlmeVo.Enums
 Imports SharedObjects
 
-Namespace Telmevia.CustomReports.PELRAVEL
+Namespace Caliber.CustomReports.PELRAVEL
 
 ''' <summary>
 ''' Renders one landscape HTML section per cost center, with twelve monthly columns starting at the
@@ -33,7 +33,7 @@ Public Class PELRAVELBudgetProjectionReportByCC
     ''' The input DataSet must hold CostCenters, NVP, ytdBalances and Budgeted0..Budgeted11 tables.
     ''' Balances0..Balances11 are read only when present.
     ''' </summary>
-    Public Sub New(ByVal cp As TelmeviaData.ConnectionParameters, ByVal iClientID As Integer, ByVal sClientName As String, ByVal sReportName As String, ByVal dStartDate As Date, ByVal dEndDate As Date, ByVal bShowAccountNumber As Boolean, ByVal bZeroBalances As Boolean, ByVal sNetIncomeLabel As String, RetainedEarningsGLAccount As Integer, FYSTartMonth As Integer, ByVal dsInput As DataSet)
+    Public Sub New(ByVal cp As CaliberData.ConnectionParameters, ByVal iClientID As Integer, ByVal sClientName As String, ByVal sReportName As String, ByVal dStartDate As Date, ByVal dEndDate As Date, ByVal bShowAccountNumber As Boolean, ByVal bZeroBalances As Boolean, ByVal sNetIncomeLabel As String, RetainedEarningsGLAccount As Integer, FYSTartMonth As Integer, ByVal dsInput As DataSet)
         MyBase.New(cp, ReportTypes.Budget_Projection_CC)
 
         mClientID = iClientID

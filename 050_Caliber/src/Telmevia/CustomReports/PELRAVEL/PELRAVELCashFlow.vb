@@ -1,8 +1,8 @@
 Imports System.Data.SqlClient
-Imports TelmeviaData
+Imports CaliberData
 Imports AlmeVo
 
-Namespace Telmevia.CustomReports.PELRAVEL
+Namespace Caliber.CustomReports.PELRAVEL
     ''' <summary>
     ''' Renders the cash-flow statement as an HTML string into mHTML. The beginning balances come
     ''' from name/value rows, and inflow and outflow accounts from the Balances table, each split

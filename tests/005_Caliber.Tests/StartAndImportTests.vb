@@ -1,0 +1,118 @@
+Imports System.IO
+Imports System.IO.Compression
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+' The program's UI thread is single-threaded apartment (its Main is STAThread): the tests that
+' build its windows run on such a thread.
+Public Module Sta
+    Public Sub Run(body As Action)
+        Dim failure As Exception = Nothing
+        Dim t As New Threading.Thread(Sub()
+                                          Try
+                                              body()
+                                          Catch ex As Exception
+                                              failure = ex
+                                          End Try
+                                      End Sub)
+        t.SetApartmentState(Threading.ApartmentState.STA)
+        t.Start()
+        t.Join()
+        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
+    End Sub
+End Module
+
+' The program's start as My.Application runs it: the splash screen, then the main window.
+Public Class StartTests
+
+    <Fact>
+    Public Sub Start_ShowsTheSplash_ThenBuildsTheMainWindow()
+        Sta.Run(AddressOf StartOnUiThread)
+    End Sub
+
+    Private Sub StartOnUiThread()
+        Dim app As New Caliber.My.MyApplication()
+        Dim run = Sub(name As String) GetType(Caliber.My.MyApplication).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(app, Nothing)
+        run("OnCreateSplashScreen")
+        Assert.IsType(Of Caliber.frmAbout)(app.SplashScreen)
+        run("OnCreateMainForm")
+        Dim main = Assert.IsType(Of Caliber.frmMain)(GetType(Caliber.My.MyApplication).GetProperty("MainForm", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(app))
+        ' The status bar the jobs report through is there.
+        main.StatusText = "Ready"
+        main.StatusBarValue = 40
+        Assert.Equal("Ready|40", main.StatusText & "|" & main.StatusBarValue)
+    End Sub
+
+End Class
+
+' The CC&R import (frmCCRs, Import button): an Excel workbook read through the OleDb Excel
+' connection, each row saved as the client's CC&R and linked to its violation item.
+Public Class CCRImportTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+    End Sub
+
+    <Fact>
+    Public Sub ImportingAWorkbook_SavesTheRowsWithCodeAndText_AndLinksTheirViolationItems()
+        Dim er As String = ""
+        Assert.True(mDB.Data.ExecuteSQL("DELETE FROM CCRAssignments; DELETE FROM KBItems; DELETE FROM KBCategories; DELETE FROM CCRs", er), er)
+        Dim file As String = WriteWorkbook({
+            {"Code", "Text", "Page", "Comment", "Category", "Item", "Action"},
+            {"A-1", "No trailers in driveways", "4", "", "Parking", "Trailer", "Remove within 7 days"},
+            {"A-2", "", "5", "", "Parking", "Boat", ""},
+            {"B-1", "Trash cans out of sight", "", "Since 2020", "Waste", "", ""}})
+
+        Caliber.Globals.DT = mDB.Data
+        Common_Objects.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+        Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+        Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(New Common_Objects.Client(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1) With {.ClientID = 1})
+        Sta.Run(Sub()
+                    Caliber.Globals.fMain = New Caliber.frmMain()
+                    Using f As New Caliber.frmCCRs()
+                        CType(GetType(Caliber.frmCCRs).GetField("_ofd", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), OpenFileDialog).FileName = file
+                        GetType(Caliber.frmCCRs).GetMethod("ImportFile", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+                    End Using
+                End Sub)
+
+        Dim ds As New DataSet
+        Assert.True(mDB.Data.SelectFill("SELECT c.Code || '|' || c.Text || '|' || COALESCE(c.Comment, '') || '|' || COALESCE(i.ItemName, '') || '|' || COALESCE(i.RequiredAction, '') AS R " &
+                                        "FROM CCRs c LEFT JOIN CCRAssignments a ON a.CCRID = c.CCRID LEFT JOIN KBItems i ON i.KBItemID = a.KBItemID WHERE c.ClientID = 1 ORDER BY c.Code", "R", ds, er), er)
+        Assert.Equal({"A-1|No trailers in driveways||Trailer|Remove within 7 days", "B-1|Trash cans out of sight|Since 2020||"},
+                     ds.Tables("R").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("R"))).ToArray())
+    End Sub
+
+    ' A one-sheet .xlsx (Sheet1) with the rows as inline strings.
+    Private Shared Function WriteWorkbook(rows As String(,)) As String
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "ccrs-" & Guid.NewGuid().ToString("N") & ".xlsx")
+        Dim sheet As New Text.StringBuilder("<worksheet xmlns=""http://schemas.openxmlformats.org/spreadsheetml/2006/main""><sheetData>")
+        For r As Integer = 0 To rows.GetLength(0) - 1
+            sheet.Append("<row r=""" & (r + 1) & """>")
+            For c As Integer = 0 To rows.GetLength(1) - 1
+                If rows(r, c) <> "" Then sheet.Append("<c r=""" & ChrW(65 + c) & (r + 1) & """ t=""inlineStr""><is><t>" & Security.SecurityElement.Escape(rows(r, c)) & "</t></is></c>")
+            Next
+            sheet.Append("</row>")
+        Next
+        sheet.Append("</sheetData></worksheet>")
+        Dim parts As New Dictionary(Of String, String) From {
+            {"[Content_Types].xml", "<Types xmlns=""http://schemas.openxmlformats.org/package/2006/content-types""><Default Extension=""rels"" ContentType=""application/vnd.openxmlformats-package.relationships+xml""/><Default Extension=""xml"" ContentType=""application/xml""/><Override PartName=""/xl/workbook.xml"" ContentType=""application/vnd.openxmlformats-officedocument.spreadsheetml.sheet.main+xml""/><Override PartName=""/xl/worksheets/sheet1.xml"" ContentType=""application/vnd.openxmlformats-officedocument.spreadsheetml.worksheet+xml""/></Types>"},
+            {"_rels/.rels", "<Relationships xmlns=""http://schemas.openxmlformats.org/package/2006/relationships""><Relationship Id=""r1"" Type=""http://schemas.openxmlformats.org/officeDocument/2006/relationships/officeDocument"" Target=""xl/workbook.xml""/></Relationships>"},
+            {"xl/workbook.xml", "<workbook xmlns=""http://schemas.openxmlformats.org/spreadsheetml/2006/main"" xmlns:r=""http://schemas.openxmlformats.org/officeDocument/2006/relationships""><sheets><sheet name=""Sheet1"" sheetId=""1"" r:id=""r1""/></sheets></workbook>"},
+            {"xl/_rels/workbook.xml.rels", "<Relationships xmlns=""http://schemas.openxmlformats.org/package/2006/relationships""><Relationship Id=""r1"" Type=""http://schemas.openxmlformats.org/officeDocument/2006/relationships/worksheet"" Target=""worksheets/sheet1.xml""/></Relationships>"},
+            {"xl/worksheets/sheet1.xml", sheet.ToString()}}
+        Using zip As ZipArchive = ZipFile.Open(path, ZipArchiveMode.Create)
+            For Each p In parts
+                Using w As New StreamWriter(zip.CreateEntry(p.Key).Open())
+                    w.Write(p.Value)
+                End Using
+            Next
+        End Using
+        Return path
+    End Function
+
+End Class

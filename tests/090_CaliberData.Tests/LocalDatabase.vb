@@ -1,0 +1,25 @@
+Imports AlmeVo.Enums
+Imports Xunit
+
+' The local database the direct connection reaches (stubs/OleDb): started, with the data host's
+' tables and the sample data, by db/setup.sh unless CALIBER_PGSQL already names one.
+Public Class LocalDatabase
+    Public ReadOnly Data As CaliberData.Data
+
+    Public Sub New()
+        If String.IsNullOrEmpty(Environment.GetEnvironmentVariable("CALIBER_PGSQL")) Then
+            Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
+            Do Until IO.File.Exists(IO.Path.Combine(dir, "db/setup.sh"))
+                dir = IO.Path.GetDirectoryName(dir.TrimEnd("/"c))
+            Loop
+            Dim p As Process = Process.Start(New ProcessStartInfo("bash", IO.Path.Combine(dir, "db/setup.sh") & " sample") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim line As String = p.StandardOutput.ReadToEnd().Trim()
+            p.WaitForExit()
+            Environment.SetEnvironmentVariable("CALIBER_PGSQL", line.Substring(line.IndexOf("'"c) + 1).TrimEnd("'"c))
+        End If
+        If Not LoggingService.LogService.IsInitialized Then LoggingService.LogService.InitSerilog("test", Function(k) Nothing)
+        Data = New CaliberData.Data("Provider=SQLOLEDB;Server=sqlhost.example;Database=CALIBER;UID=caliber;PWD=pw", "http:////wsCaliber.asmx", ConnectionTypes.DirectOnly)
+        Dim er As String = ""
+        Assert.True(Data.ExecuteSQL("DROP TABLE IF EXISTS test_units; CREATE TABLE test_units (id int, name varchar(40))", er), er)
+    End Sub
+End Class
