@@ -216,7 +216,7 @@ Partial Module Functions
 
         'Word
         Dim clsRootKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.ClassesRoot
-        officeKey = clsRootKey.OpenSubKey("\Word.Application\CurVer", False)
+        officeKey = clsRootKey.OpenSubKey("Word.Application\CurVer", False)
 
         If Not officeKey Is Nothing Then
             ' The CurVer default value ends in the version after the last dot. For example,
@@ -240,7 +240,7 @@ Partial Module Functions
         End If
 
         'Excel
-        officeKey = clsRootKey.OpenSubKey("\Excel.Application\CurVer", False)
+        officeKey = clsRootKey.OpenSubKey("Excel.Application\CurVer", False)
 
         If Not officeKey Is Nothing Then
             excelKeyValue = officeKey.GetValue(String.Empty)
