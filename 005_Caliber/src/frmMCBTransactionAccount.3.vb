@@ -115,10 +115,10 @@ Partial Public Class frmMCBTransactionAccount
             ElseIf curTransaction.IsInDispute() Then
                 If n Mod 2 = 0 Then rowColor = Color.FromArgb(248, 140, 0) Else rowColor = Color.FromArgb(255, 147, 7)
 
-            ElseIf curTransaction.TransactionType = MCBTransactionType.Debit AndAlso curTransaction.Amount <> curTransaction.AppliedAmount Then
+            ElseIf curTransaction.TransactionType = MCBTransactionType.Invoice AndAlso curTransaction.Amount <> curTransaction.AppliedAmount Then
                 If n Mod 2 = 0 Then rowColor = Color.FromArgb(194, 86, 95) Else rowColor = Color.FromArgb(201, 93, 102)
 
-            ElseIf curTransaction.TransactionType = MCBTransactionType.Credit AndAlso Not -curTransaction.Amount = curTransaction.AppliedAmount Then
+            ElseIf curTransaction.TransactionType = MCBTransactionType.Payment AndAlso Not -curTransaction.Amount = curTransaction.AppliedAmount Then
                 If n Mod 2 = 0 Then rowColor = Color.FromArgb(124, 191, 114) Else rowColor = Color.FromArgb(131, 198, 121)
 
             End If

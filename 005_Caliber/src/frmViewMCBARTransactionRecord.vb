@@ -130,12 +130,12 @@ Public Class frmViewMCBARTransactionRecord
             ' AndAlso keeps DirectCast from running on non-payment transactions. An AR_Payment
             ' that is not a McbArPaymentTransaction throws here, and the rest of this block is
             ' skipped.
-            SetLinkLabelVisible_THREADSAFE(llViewPayment, IIf(mCurTrans.TransactionType = Enums.MCBTransactionType.AR_Payment AndAlso
+            SetLinkLabelVisible_THREADSAFE(llViewPayment, IIf(mCurTrans.TransactionType = Enums.MCBTransactionType.Payment AndAlso
                                                               DirectCast(mCurTrans, MCBTransactions.McbArPaymentTransaction).PaymentId <> 0, True, False))
 
             SetLinkLabelTag_THREADSAFE(llViewInvoice, mCurTrans.RefundInvoiceID)
 
-            If mCurTrans.TransactionType = Enums.MCBTransactionType.AR_Payment Then
+            If mCurTrans.TransactionType = Enums.MCBTransactionType.Payment Then
                 SetLabelText_THREADSAFE(lblBalanceDue, "Unapplied:")
             End If
         Catch ex As Exception
@@ -167,7 +167,7 @@ Public Class frmViewMCBARTransactionRecord
 
         Try
             If Not mCurTrans.IsReversed Then
-                If mCurTrans.TransactionType = Enums.MCBTransactionType.AR_Payment OrElse
+                If mCurTrans.TransactionType = Enums.MCBTransactionType.Payment OrElse
                 (mCurTrans.TransactionType = Enums.MCBTransactionType.AR_Fee AndAlso DirectCast(mCurTrans, MCBTransactions.McbArNonBillableTransaction).PostingCodeType = Globals.iFinanceChargePostingCodeType) Then
                     SetTextBoxText_THREADSAFE(txtOpenAmount, CDbl(mCurTrans.FormattedAmount).ToString("C2") - mAmountApplied)
                 End If

@@ -34,7 +34,7 @@ Friend Class usMCBChargesDashboard
         For Each mDR As DataRow In mDS.Tables("Details").Rows
             ' A null Status reads as 0. Rows of any other status change no label but still set
             ' hasCharges.
-            If AlmeVo.xNullFunctions.iNull(mDR("Status"), 0, True) = AlmeVo.Enums.MCBChargeStatus.Pending Then
+            If AlmeVo.xNullFunctions.iNull(mDR("Status"), 0, True) = AlmeVo.Enums.MCBChargeStatus.PendingReview Then
                 lblTotalItemsPending.Text = $"{AlmeVo.xNullFunctions.iNull(mDR("TotalItems"), 0, True)} Items"
                 ' The en-US culture is fixed, so 1234.5 shows as "$1,234.50" whatever the
                 ' machine's regional settings.

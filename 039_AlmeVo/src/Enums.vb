@@ -2410,8 +2410,6 @@ Public Class Enums
         <Description("Ready to Post")> ReadyToPost
         Posted
         Cancelled
-        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
-        Pending = PendingReview
     End Enum
 
 
@@ -2419,13 +2417,9 @@ Public Class Enums
         Invoice
         Payment
         <Description("Non-Billable")> NonBillable
-        ' Names the program (005) uses: the same as a member above, or one no member above stands for.
-        AR_Payment = Payment
+        ' Names the program (005) uses that no member above stands for.
         AR_Fee = 3
         AR_Interest = 4
-        ' The ledger sides of the company billing entries (005 frmMCBTransactionAccount): invoices are debits, payments credits.
-        Debit = Invoice
-        Credit = Payment
     End Enum
 
     Public Enum MMContactDefaultTypes
