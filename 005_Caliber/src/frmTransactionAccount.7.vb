@@ -395,7 +395,7 @@ Partial Public Class frmTransactionAccount
     End Sub
 
     '-------------------------------------------------------------------------------
-    Public Sub AddToPCBuckets(ByRef pcBuckets As ArrayList, ByVal art As ARTransaction)
+    Public Sub AddToPCBuckets(ByRef pcBuckets As ArrayList, ByVal art As ARTransaction) Implements ITransactionAccountView.AddToPCBuckets
         ' Each bucket is a ListItem whose Value is the posting code ID and whose Tag is the
         ' running open balance for that code.
         Dim pc As CaliberData.PostingCode = art.PostingCode
@@ -421,7 +421,7 @@ Partial Public Class frmTransactionAccount
     End Sub
 
     '-------------------------------------------------------------------------------
-    Public Sub SelectItem(ByVal tid As Integer)
+    Public Sub SelectItem(ByVal tid As Integer) Implements ITransactionAccountView.SelectItem
         ' The grid row to select is the transaction's position in ARTCollection. An unknown ID
         ' selects nothing.
         For Each art As ARTransaction In ARTCollection

@@ -638,7 +638,7 @@ Public Class ucAccountNotes
         MsgBox(message, MsgBoxStyle.Exclamation, title)
     End Sub
 
-    Friend Sub LoadUnitAndAccount(unitAccount As UnitAccount, unit As Unit)
+    Friend Sub LoadUnitAndAccount(unitAccount As UnitAccount, unit As Unit) Implements IAccountNotesView.LoadUnitAndAccount
         Me._unit = unit
         _unitAccount = unitAccount
     End Sub

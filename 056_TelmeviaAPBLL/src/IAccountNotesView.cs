@@ -22,5 +22,7 @@ namespace Telmevia.AP.BLL
         int GetFilters();
 
         void ShowExclamationMessage(string title, string message);
+
+        void LoadUnitAndAccount(UnitAccount unitAccount, Unit unit);
     }
 }

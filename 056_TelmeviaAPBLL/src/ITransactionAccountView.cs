@@ -22,5 +22,10 @@ namespace Telmevia.AP.BLL
         /// Called with the ID captured before the list was replaced.
         /// </summary>
         void SelectedUnitTransactionAccountById(int transactionAccountId);
+
+        /// <summary>Adds the transaction's open balance to the bucket of its posting code.</summary>
+        void AddToPCBuckets(ref System.Collections.ArrayList pcBuckets, Common_Objects.ARTransaction art);
+
+        void SelectItem(int tid);
     }
 }

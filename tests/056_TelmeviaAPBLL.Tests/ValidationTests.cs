@@ -45,5 +45,6 @@ public class ValidationTests
         public int UnitId => 1;
         public int GetFilters() => 0;
         public void ShowExclamationMessage(string title, string message) => Shown = title;
+        public void LoadUnitAndAccount(UnitAccount unitAccount, Unit unit) { }
     }
 }
