@@ -179,16 +179,16 @@ Partial Public Class frmInvoiceViewer
             Case AlmeVo.Enums.InvoiceStatuses.OnHold : Return "On Hold"
             Case AlmeVo.Enums.InvoiceStatuses.PostedToAP : Return "Posted to GL"
             Case AlmeVo.Enums.InvoiceStatuses.APApproved : Return "AP Approved"
-            Case AlmeVo.Enums.InvoiceStatuses.ManagerApproved : Return "Manager Approved"
+            Case AlmeVo.Enums.InvoiceStatuses.MgrApproved : Return "Manager Approved"
             Case AlmeVo.Enums.InvoiceStatuses.BoardApproved : Return "Board Approved"
             Case AlmeVo.Enums.InvoiceStatuses.ReadyToPay : Return "Ready to Pay"
             Case AlmeVo.Enums.InvoiceStatuses.Rejected : Return "Rejected"
             Case AlmeVo.Enums.InvoiceStatuses.Voided : Return "Voided"
-            Case AlmeVo.Enums.InvoiceStatuses.PartialPayment : Return "Partially Paid"
-            Case AlmeVo.Enums.InvoiceStatuses.PaidInFull : Return "Fully Paid"
+            Case AlmeVo.Enums.InvoiceStatuses.PartiallyPaid : Return "Partially Paid"
+            Case AlmeVo.Enums.InvoiceStatuses.FullyPaid : Return "Fully Paid"
             Case AlmeVo.Enums.InvoiceStatuses.Overpaid : Return "Overpaid"
             Case AlmeVo.Enums.InvoiceStatuses.AwaitingAPApproval : Return "Awaiting AP Approval"
-            Case AlmeVo.Enums.InvoiceStatuses.AwaitingManagerApproval : Return "Awaiting Manager Approval"
+            Case AlmeVo.Enums.InvoiceStatuses.AwaitingMgrApproval : Return "Awaiting Manager Approval"
             Case AlmeVo.Enums.InvoiceStatuses.AwaitingBoardApproval : Return "Awaiting Board Approval"
             Case Else : Return ""
         End Select
@@ -206,16 +206,16 @@ Partial Public Class frmInvoiceViewer
             Case "On Hold" : Return AlmeVo.Enums.InvoiceStatuses.OnHold
             Case "Posted to GL" : Return AlmeVo.Enums.InvoiceStatuses.PostedToAP
             Case "AP Approved" : Return AlmeVo.Enums.InvoiceStatuses.APApproved
-            Case "Manager Approved" : Return AlmeVo.Enums.InvoiceStatuses.ManagerApproved
+            Case "Manager Approved" : Return AlmeVo.Enums.InvoiceStatuses.MgrApproved
             Case "Board Approved" : Return AlmeVo.Enums.InvoiceStatuses.BoardApproved
             Case "Ready to Pay" : Return AlmeVo.Enums.InvoiceStatuses.ReadyToPay
             Case "Rejected" : Return AlmeVo.Enums.InvoiceStatuses.Rejected
             Case "Voided" : Return AlmeVo.Enums.InvoiceStatuses.Voided
-            Case "Partially Paid" : Return AlmeVo.Enums.InvoiceStatuses.PartialPayment
-            Case "Fully Paid" : Return AlmeVo.Enums.InvoiceStatuses.PaidInFull
+            Case "Partially Paid" : Return AlmeVo.Enums.InvoiceStatuses.PartiallyPaid
+            Case "Fully Paid" : Return AlmeVo.Enums.InvoiceStatuses.FullyPaid
             Case "Overpaid" : Return AlmeVo.Enums.InvoiceStatuses.Overpaid
             Case "Awaiting AP Approval" : Return AlmeVo.Enums.InvoiceStatuses.AwaitingAPApproval
-            Case "Awaiting Manager Approval" : Return AlmeVo.Enums.InvoiceStatuses.AwaitingManagerApproval
+            Case "Awaiting Manager Approval" : Return AlmeVo.Enums.InvoiceStatuses.AwaitingMgrApproval
             Case "Awaiting Board Approval" : Return AlmeVo.Enums.InvoiceStatuses.AwaitingBoardApproval
             Case Else : Return AlmeVo.Enums.InvoiceStatuses.Unknown
         End Select

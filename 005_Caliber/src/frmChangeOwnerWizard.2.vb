@@ -184,7 +184,7 @@ Partial Public Class frmChangeOwnerWizard
             Dim cancelledstatus As ProblemStatus = Nothing
 
             For Each ps As ProblemStatus In problemStatuses
-                If ps.BaseType = AlmeVo.Enums.MaintenanceStatuses.CancelledCancelled Then
+                If ps.BaseType = AlmeVo.Enums.MaintenanceStatuses.Cancelled Then
 
                     cancelledstatus = ps
                     ' Stops at the first match, so later statuses with the same base type are

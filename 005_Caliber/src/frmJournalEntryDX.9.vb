@@ -254,9 +254,9 @@ Partial Public Class frmJournalEntryDX
                         ed = DateAdd(DateInterval.Month, 1, ed)
                     Case Enums.Frequencies.Quarterly
                         ed = DateAdd(DateInterval.Month, 3, ed)
-                    Case Enums.Frequencies.SemiAnnual
+                    Case Enums.Frequencies.SemiAnnually
                         ed = DateAdd(DateInterval.Month, 6, ed)
-                    Case Enums.Frequencies.Annual
+                    Case Enums.Frequencies.Annually
                         ed = DateAdd(DateInterval.Year, 1, ed)
                 End Select
 

@@ -541,7 +541,7 @@ Public Class frmMUO
                             Dim em As New EmailAddress
                             em.RefType = ObjectTypes.Contact
                             em.RefID = c.ContactID
-                            em.EmailType = EmailTypes.Normal
+                            em.EmailType = EmailTypes.Personal
                             em.Email = colVal
                             em.NameOption = NameOptions.FirstName1
                             em.State = ObjectStates.Added
@@ -561,7 +561,7 @@ Public Class frmMUO
                             Dim em As New EmailAddress
                             em.RefType = ObjectTypes.Contact
                             em.RefID = c.ContactID
-                            em.EmailType = EmailTypes.Normal
+                            em.EmailType = EmailTypes.Personal
                             em.Email = colVal
                             em.NameOption = NameOptions.FirstName2
                             em.State = ObjectStates.Added

@@ -2015,7 +2015,6 @@ Public Class Enums
         Personal
         Work
         ' The plain address kind (005 forms).
-        Normal = Personal
     End Enum
 
     ''' <summary>
@@ -2115,8 +2114,6 @@ Public Class Enums
         ' Names the Common_Objects files use that no member above stands for.
         Triannualy = 5
         ' Names the report files (089) use.
-        Annual = Annually
-        SemiAnnual = SemiAnnually
     End Enum
 
     Public Enum GLHistoryOptions
@@ -2233,10 +2230,6 @@ Public Class Enums
         AwaitingBoardApproval = 17
         ShowAll = 18
         ' Names the 005 (Caliber) files use.
-        AwaitingManagerApproval = AwaitingMgrApproval
-        ManagerApproved = MgrApproved
-        PaidInFull = FullyPaid
-        PartialPayment = PartiallyPaid
         PostedToAP = 23
         Unknown = 24
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
@@ -2503,7 +2496,6 @@ Public Class Enums
         Manual = 6
         ' Names the 005 (Caliber) files use.
         Cancelled = 7
-        CancelledCancelled = Cancelled
     End Enum
 
     Public Enum MappingTypes

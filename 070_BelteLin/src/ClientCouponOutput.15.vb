@@ -518,7 +518,7 @@ Partial Public Class ClientCouponOutput
                                     dueDate = dueDate.AddMonths(1)
                                 Case AlmeVo.Enums.Frequencies.Quarterly
                                     dueDate = dueDate.AddMonths(3)
-                                Case AlmeVo.Enums.Frequencies.SemiAnnual
+                                Case AlmeVo.Enums.Frequencies.SemiAnnually
                                     dueDate = dueDate.AddMonths(6)
 
                             End Select

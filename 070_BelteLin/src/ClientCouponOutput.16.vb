@@ -404,7 +404,7 @@ Partial Public Class ClientCouponOutput
                                         couponDate = couponDate.AddMonths(1)
                                     Case Frequencies.Quarterly
                                         couponDate = couponDate.AddMonths(3)
-                                    Case Frequencies.SemiAnnual
+                                    Case Frequencies.SemiAnnually
                                         couponDate = couponDate.AddMonths(6)
                                     Case Frequencies.Annually
                                         couponDate = couponDate.AddMonths(12)

@@ -289,7 +289,7 @@ Partial Public Class ClientCouponOutput
                         ' A frequency outside these four leaves sMos at 0, so the coupon count
                         ' below cannot be converted and the run returns False.
                         Select Case c.Frequency
-                            Case Frequencies.Annual
+                            Case Frequencies.Annually
                                 freq = "A"
                                 sMos = 12
                             Case Frequencies.Monthly
@@ -298,7 +298,7 @@ Partial Public Class ClientCouponOutput
                             Case Frequencies.Quarterly
                                 freq = "Q"
                                 sMos = 3
-                            Case Frequencies.SemiAnnual
+                            Case Frequencies.SemiAnnually
                                 freq = "SA"
                                 sMos = 6
                         End Select

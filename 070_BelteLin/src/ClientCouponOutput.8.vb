@@ -280,7 +280,7 @@ Partial Public Class ClientCouponOutput
 										thisDate = thisDate.AddMonths(1)
 									Case Enums.Frequencies.Quarterly
 										thisDate = thisDate.AddMonths(3)
-									Case Enums.Frequencies.SemiAnnual
+									Case Enums.Frequencies.SemiAnnually
 										thisDate = thisDate.AddMonths(6)
 								End Select
 							End While

@@ -174,13 +174,13 @@ Public Class LeaseProfile
         ' Converts the periodic amount to an annual one. Example: a monthly 1250.00 becomes
         ' 15000.00.
         Select Case CInt(iNull(R("Frequency")))
-          Case Enums.Frequencies.Annual
+          Case Enums.Frequencies.Annually
             totalReportAnnualAmount = amount
           Case Enums.Frequencies.Monthly
             totalReportAnnualAmount = amount * 12
           Case Enums.Frequencies.Quarterly
             totalReportAnnualAmount = amount * 4
-          Case Enums.Frequencies.SemiAnnual
+          Case Enums.Frequencies.SemiAnnually
             totalReportAnnualAmount = amount * 2
         End Select
         ' amountPerSQFT is overwritten here with the annual figure divided by mSeqUnits, so the
