@@ -1243,16 +1243,16 @@ Partial Public Class frmReports
               Dim MyCashFlow = New Reports.CashFlowStatement(cp, mClientID, frmOptions.ARAccounts, frmOptions.StartDate, frmOptions.EndDate, "Cash Flow Statement", LocalClientName)
               mListThreadedReports.Add(MyCashFlow)
 
-            Case Enums.ReportTypes.PELRAVELCashFlow
+            Case Enums.ReportTypes.PELRAVELCashFlowReport
               Dim frmCF = New Common_Objects.frmReportOptions(True, False, False, False, False, False, False)
               If frmCF.ShowDialog = DialogResult.Cancel Then Exit Sub
-              Dim cfGenerator = New Reports.PELRAVELCustomReportDataGenerator(cp, mClientID, LocalClientName, "Cash Flow", frmCF.FromDate, frmCF.ToDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, 0, 0, Enums.ReportTypes.PELRAVELCashFlow)
+              Dim cfGenerator = New Reports.PELRAVELCustomReportDataGenerator(cp, mClientID, LocalClientName, "Cash Flow", frmCF.FromDate, frmCF.ToDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, 0, 0, Enums.ReportTypes.PELRAVELCashFlowReport)
               If Not cfGenerator.GenerateDataset(strError) Then
                 MsgBox(strError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                 Exit Sub
               End If
               Dim cfDataset As DataSet = cfGenerator.Dataset
-              Dim kcr = New Caliber.CustomReports.PELRAVEL.CustomReport(cp, mClientID, LocalClientName, "Cash Flow", frmCF.FromDate, frmCF.ToDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, cfDataset, Enums.ReportTypes.PELRAVELCashFlow)
+              Dim kcr = New Caliber.CustomReports.PELRAVEL.CustomReport(cp, mClientID, LocalClientName, "Cash Flow", frmCF.FromDate, frmCF.ToDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, cfDataset, Enums.ReportTypes.PELRAVELCashFlowReport)
               mListThreadedReports.Add(kcr)
 
             Case Enums.ReportTypes.GLReportRefined
@@ -1267,10 +1267,10 @@ Partial Public Class frmReports
               Dim MyGLReportCC = New Reports.GLReportRefinedByCC(cp, mClientID, frmOptions.ARAccounts, frmOptions.StartDate, frmOptions.EndDate, "General Ledger Report", LocalClientName, frmOptions.ZeroBalances, frmOptions.CostCenters, frmOptions.RemoveVoids, frmOptions.SelectedSources, frmOptions.ShowGLIDs)
               mListThreadedReports.Add(MyGLReportCC)
 
-            Case Enums.ReportTypes.IxrivoCustomBalanceSheetReport
+            Case Enums.ReportTypes.IxrivoCustomBalanceSheet
               Dim frmBS = New Common_Objects.frmReportOptions(False, False, False, False, False, False, False)
               If frmBS.ShowDialog = DialogResult.Cancel Then Exit Sub
-              Dim ixrivoGenerator = New Reports.IxrivoCustomBalanceSheetDataGenerator(cp, mClientID, LocalClientName, "Balance Sheet", frmBS.ToDate, True, LocalOperatingREGLID, LocalReserveREGLID, LocalFYStartMonth, Enums.ReportTypes.IxrivoCustomBalanceSheetReport)
+              Dim ixrivoGenerator = New Reports.IxrivoCustomBalanceSheetDataGenerator(cp, mClientID, LocalClientName, "Balance Sheet", frmBS.ToDate, True, LocalOperatingREGLID, LocalReserveREGLID, LocalFYStartMonth, Enums.ReportTypes.IxrivoCustomBalanceSheet)
               If Not ixrivoGenerator.GenerateDataset(strError) Then
                 ' DoEvents pumps pending window messages so the form repaints before the modal
                 ' error box blocks the UI thread.
@@ -1279,7 +1279,7 @@ Partial Public Class frmReports
                 Exit Sub
               End If
               Dim ixrivoDataset As DataSet = ixrivoGenerator.Dataset
-              Dim kcr = New Caliber.CustomReports.Ixrivo.CustomReport(cp, mClientID, LocalClientName, "Balance Sheet", frmBS.FromDate, frmBS.ToDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, ixrivoDataset, Enums.ReportTypes.IxrivoCustomBalanceSheetReport)
+              Dim kcr = New Caliber.CustomReports.Ixrivo.CustomReport(cp, mClientID, LocalClientName, "Balance Sheet", frmBS.FromDate, frmBS.ToDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, ixrivoDataset, Enums.ReportTypes.IxrivoCustomBalanceSheet)
               mListThreadedReports.Add(kcr)
 
             Case Enums.ReportTypes.HomeLevelAccountBalance
@@ -1289,17 +1289,17 @@ Partial Public Class frmReports
               Dim R As New Reports.HomeLevelClientGLBalanceReport(cp, frm.SelectedAccountNumber, frm.EndDate, myName)
               mListThreadedReports.Add(R)
 
-            Case Enums.ReportTypes.PELRAVELBudgetProjection
+            Case Enums.ReportTypes.PELRAVELBudgetProjectionReport
               Dim frmBP As New Common_Objects.frmMSIBProjection(mClientID)
               If frmBP.ShowDialog = DialogResult.Cancel Then Exit Sub
 
-              Dim bpr = New Reports.PELRAVELCustomReportDataGenerator(cp, mClientID, LocalClientName, "Budget Projection Report", Nothing, frmBP.ReportDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, frmBP.SelectedCurrentBudgetID, frmBP.ProjectedBudgetID, Enums.ReportTypes.PELRAVELBudgetProjection)
+              Dim bpr = New Reports.PELRAVELCustomReportDataGenerator(cp, mClientID, LocalClientName, "Budget Projection Report", Nothing, frmBP.ReportDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, frmBP.SelectedCurrentBudgetID, frmBP.ProjectedBudgetID, Enums.ReportTypes.PELRAVELBudgetProjectionReport)
               Dim bSuccess As Boolean = bpr.GenerateDataset(strError)
               If Not bSuccess Then
                 MsgBox(strError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                 Exit Sub
               End If
-              Dim kcr = New Caliber.CustomReports.PELRAVEL.CustomReport(cp, mClientID, LocalClientName, "Budget Projection Report", Nothing, frmBP.ReportDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, bpr.Dataset, Enums.ReportTypes.PELRAVELBudgetProjection)
+              Dim kcr = New Caliber.CustomReports.PELRAVEL.CustomReport(cp, mClientID, LocalClientName, "Budget Projection Report", Nothing, frmBP.ReportDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, bpr.Dataset, Enums.ReportTypes.PELRAVELBudgetProjectionReport)
               mListThreadedReports.Add(kcr)
 
             Case Enums.ReportTypes.ReserveStatementCC
@@ -1336,17 +1336,17 @@ Partial Public Class frmReports
               Dim kcr = New Caliber.CustomReports.Keys.CustomReport(cp, mClientID, LocalClientName, "Resident/Staff Requests", frmKeys.ToDate, frmKeys.FromDate, False, False, "", 0, 0, keysDataset)
               mListThreadedReports.Add(kcr)
 
-            Case Enums.ReportTypes.BellanexCustomBudgetComparison
+            Case Enums.ReportTypes.BellanexBudgetComparison
               Dim frmBC = New Common_Objects.frmReportOptions(False, False, False, False, False, False, False)
               If frmBC.ShowDialog = DialogResult.Cancel Then Exit Sub
-              Dim bellanexGenerator = New Reports.BellanexCustomReportDataGenerator(cp, mClientID, LocalClientName, "Budget Comparison Report", frmBC.FromDate, frmBC.ToDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, 0, Enums.ReportTypes.BellanexCustomBudgetComparison)
+              Dim bellanexGenerator = New Reports.BellanexCustomReportDataGenerator(cp, mClientID, LocalClientName, "Budget Comparison Report", frmBC.FromDate, frmBC.ToDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, 0, Enums.ReportTypes.BellanexBudgetComparison)
               If Not bellanexGenerator.GenerateDataset(strError) Then
                 System.Windows.Forms.Application.DoEvents()
                 MsgBox(strError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                 Exit Sub
               End If
               Dim bellanexDataset As DataSet = bellanexGenerator.Dataset
-              Dim kcr = New Caliber.CustomReports.Bellanex.CustomReport(cp, mClientID, LocalClientName, "Budget Comparison Report", frmBC.FromDate, frmBC.ToDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, bellanexDataset, Enums.ReportTypes.BellanexCustomBudgetComparison)
+              Dim kcr = New Caliber.CustomReports.Bellanex.CustomReport(cp, mClientID, LocalClientName, "Budget Comparison Report", frmBC.FromDate, frmBC.ToDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, bellanexDataset, Enums.ReportTypes.BellanexBudgetComparison)
               mListThreadedReports.Add(kcr)
 
             Case Enums.ReportTypes.AllJEReport
@@ -1429,16 +1429,16 @@ Partial Public Class frmReports
               Dim usageSummary = New Reports.CaliberWebUsageSummary(cp, "Caliber Portal Usage Summary Report")
               mListThreadedReports.Add(usageSummary)
 
-            Case Enums.ReportTypes.PELRAVELBudgetDetail
+            Case Enums.ReportTypes.PELRAVELBudgetDetailReport
               Dim frmBudget As New Common_Objects.frmReportOptionsBudgetSelect(mClientID, 1)
               If frmBudget.ShowDialog = DialogResult.Cancel Then Exit Sub
-              Dim detailGenerator = New Reports.PELRAVELCustomReportDataGenerator(cp, mClientID, LocalClientName, "Budget Detail Report", Nothing, frmBudget.ReportDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, frmBudget.SelectedBudget, 0, Enums.ReportTypes.PELRAVELBudgetDetail)
+              Dim detailGenerator = New Reports.PELRAVELCustomReportDataGenerator(cp, mClientID, LocalClientName, "Budget Detail Report", Nothing, frmBudget.ReportDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, frmBudget.SelectedBudget, 0, Enums.ReportTypes.PELRAVELBudgetDetailReport)
               If Not detailGenerator.GenerateDataset(strError) Then
                 MsgBox(strError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                 Exit Sub
               End If
               Dim detailDataset As DataSet = detailGenerator.Dataset
-              Dim kcr = New Caliber.CustomReports.PELRAVEL.CustomReport(cp, mClientID, LocalClientName, "Budget Detail Report", Nothing, frmBudget.ReportDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, detailDataset, Enums.ReportTypes.PELRAVELBudgetDetail)
+              Dim kcr = New Caliber.CustomReports.PELRAVEL.CustomReport(cp, mClientID, LocalClientName, "Budget Detail Report", Nothing, frmBudget.ReportDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, detailDataset, Enums.ReportTypes.PELRAVELBudgetDetailReport)
               mListThreadedReports.Add(kcr)
 
             Case Enums.ReportTypes.UnitReport
@@ -1495,16 +1495,16 @@ Partial Public Class frmReports
               Dim mySD = New Reports.SecurityDepositReport(cp, mClientID, "Security Deposits", LocalClientName, frmSD.ToDate)
               mListThreadedReports.Add(mySD)
 
-            Case Enums.ReportTypes.PELRAVELBudgetSummary
+            Case Enums.ReportTypes.PELRAVELBudgetSummaryReport
               Dim frmBudget As New Common_Objects.frmReportOptionsBudgetSelect(mClientID, 1)
               If frmBudget.ShowDialog = DialogResult.Cancel Then Exit Sub
-              Dim summaryGenerator = New Reports.PELRAVELCustomReportDataGenerator(cp, mClientID, LocalClientName, "Budget Summary Report", Nothing, frmBudget.ReportDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, frmBudget.SelectedBudget, 0, Enums.ReportTypes.PELRAVELBudgetSummary)
+              Dim summaryGenerator = New Reports.PELRAVELCustomReportDataGenerator(cp, mClientID, LocalClientName, "Budget Summary Report", Nothing, frmBudget.ReportDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, frmBudget.SelectedBudget, 0, Enums.ReportTypes.PELRAVELBudgetSummaryReport)
               If Not summaryGenerator.GenerateDataset(strError) Then
                 MsgBox(strError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                 Exit Sub
               End If
               Dim summaryDataset As DataSet = summaryGenerator.Dataset
-              Dim kcr = New Caliber.CustomReports.PELRAVEL.CustomReport(cp, mClientID, LocalClientName, "Budget Summary Report", Nothing, frmBudget.ReportDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, summaryDataset, Enums.ReportTypes.PELRAVELBudgetSummary)
+              Dim kcr = New Caliber.CustomReports.PELRAVEL.CustomReport(cp, mClientID, LocalClientName, "Budget Summary Report", Nothing, frmBudget.ReportDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, summaryDataset, Enums.ReportTypes.PELRAVELBudgetSummaryReport)
               mListThreadedReports.Add(kcr)
 
             Case Enums.ReportTypes.OwnerRoster
@@ -1583,31 +1583,31 @@ Partial Public Class frmReports
               Dim kcr = New Caliber.CustomReports.PELRAVEL.CustomReport(cp, mClientID, LocalClientName, "Budget Comparison Report By Cost Center", frmBC.FromDate, frmBC.ToDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, bcDataset, Enums.ReportTypes.PELRAVELBudgetComparisonByCC)
               mListThreadedReports.Add(kcr)
 
-            Case Enums.ReportTypes.PELRAVELBudgetDetailByCC
+            Case Enums.ReportTypes.PELRAVELBudgetDetailReportByCC
               Dim frmBudget As New Common_Objects.frmReportOptionsBudgetSelect(mClientID, 1)
               If frmBudget.ShowDialog = DialogResult.Cancel Then Exit Sub
-              Dim detailGenerator = New Reports.PELRAVELCustomReportDataGenerator(cp, mClientID, LocalClientName, "Budget Detail Report By Cost Center", Nothing, frmBudget.ReportDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, frmBudget.SelectedBudget, 0, Enums.ReportTypes.PELRAVELBudgetDetailByCC)
+              Dim detailGenerator = New Reports.PELRAVELCustomReportDataGenerator(cp, mClientID, LocalClientName, "Budget Detail Report By Cost Center", Nothing, frmBudget.ReportDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, frmBudget.SelectedBudget, 0, Enums.ReportTypes.PELRAVELBudgetDetailReportByCC)
               If Not detailGenerator.GenerateDataset(strError) Then
                 MsgBox(strError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                 Exit Sub
               End If
               Dim detailDataset As DataSet = detailGenerator.Dataset
-              Dim kcr = New Caliber.CustomReports.PELRAVEL.CustomReport(cp, mClientID, LocalClientName, "Budget Detail Report By Cost Center", Nothing, frmBudget.ReportDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, detailDataset, Enums.ReportTypes.PELRAVELBudgetDetailByCC)
+              Dim kcr = New Caliber.CustomReports.PELRAVEL.CustomReport(cp, mClientID, LocalClientName, "Budget Detail Report By Cost Center", Nothing, frmBudget.ReportDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, detailDataset, Enums.ReportTypes.PELRAVELBudgetDetailReportByCC)
               mListThreadedReports.Add(kcr)
 
-            Case Enums.ReportTypes.PELRAVELBudgetProjectionByCC
+            Case Enums.ReportTypes.PELRAVELBudgetProjectionReportByCC
               Dim frmBP As New Common_Objects.frmMSIBProjection(mClientID)
               If frmBP.ShowDialog = DialogResult.Cancel Then Exit Sub
-              Dim bpr = New Reports.PELRAVELCustomReportDataGenerator(cp, mClientID, LocalClientName, "Budget Projection Report By Cost Center", Nothing, frmBP.ReportDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, frmBP.SelectedCurrentBudgetID, frmBP.ProjectedBudgetID, Enums.ReportTypes.PELRAVELBudgetProjectionByCC)
+              Dim bpr = New Reports.PELRAVELCustomReportDataGenerator(cp, mClientID, LocalClientName, "Budget Projection Report By Cost Center", Nothing, frmBP.ReportDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, frmBP.SelectedCurrentBudgetID, frmBP.ProjectedBudgetID, Enums.ReportTypes.PELRAVELBudgetProjectionReportByCC)
               If Not bpr.GenerateDataset(strError) Then
                 MsgBox(strError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                 Exit Sub
               End If
               Dim projectionDataset As DataSet = bpr.Dataset
-              Dim kcr = New Caliber.CustomReports.PELRAVEL.CustomReport(cp, mClientID, LocalClientName, "Budget Projection Report By Cost Center", Nothing, frmBP.ReportDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, projectionDataset, Enums.ReportTypes.PELRAVELBudgetProjectionByCC)
+              Dim kcr = New Caliber.CustomReports.PELRAVEL.CustomReport(cp, mClientID, LocalClientName, "Budget Projection Report By Cost Center", Nothing, frmBP.ReportDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, projectionDataset, Enums.ReportTypes.PELRAVELBudgetProjectionReportByCC)
               mListThreadedReports.Add(kcr)
 
-            Case Enums.ReportTypes.PELRAVELCashFlowByCC
+            Case Enums.ReportTypes.PELRAVELCashFlowReportByCC
               Dim frmCF = New Common_Objects.frmReportOptions(True, False, True, mClientID, False, False, False, False)
               If frmCF.ShowDialog = DialogResult.Cancel Then Exit Sub
               ' Same cost center table as the budget comparison by cost center, here attached to
@@ -1623,7 +1623,7 @@ Partial Public Class frmReports
                 inputCostCenters.Rows.Add(costCenterRow)
               Next
               inputCostCenters.AcceptChanges()
-              Dim cfGenerator = New Reports.PELRAVELCustomReportDataGenerator(cp, mClientID, LocalClientName, "Cash Flow By Cost Center", frmCF.FromDate, frmCF.ToDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, 0, 0, Enums.ReportTypes.PELRAVELCashFlowByCC)
+              Dim cfGenerator = New Reports.PELRAVELCustomReportDataGenerator(cp, mClientID, LocalClientName, "Cash Flow By Cost Center", frmCF.FromDate, frmCF.ToDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, 0, 0, Enums.ReportTypes.PELRAVELCashFlowReportByCC)
               If Not cfGenerator.GenerateDataset(strError) Then
                 MsgBox(strError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                 Exit Sub
@@ -1631,7 +1631,7 @@ Partial Public Class frmReports
               Dim cfDataset As DataSet = cfGenerator.Dataset
               cfDataset.Tables.Add(inputCostCenters)
               cfDataset.AcceptChanges()
-              Dim kcr = New Caliber.CustomReports.PELRAVEL.CustomReport(cp, mClientID, LocalClientName, "Cash Flow By Cost Center", frmCF.FromDate, frmCF.ToDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, cfDataset, Enums.ReportTypes.PELRAVELCashFlowByCC)
+              Dim kcr = New Caliber.CustomReports.PELRAVEL.CustomReport(cp, mClientID, LocalClientName, "Cash Flow By Cost Center", frmCF.FromDate, frmCF.ToDate, True, False, "Net Income", LocalOperatingREGLID, LocalFYStartMonth, cfDataset, Enums.ReportTypes.PELRAVELCashFlowReportByCC)
               mListThreadedReports.Add(kcr)
 
             Case Enums.ReportTypes.LettersReport

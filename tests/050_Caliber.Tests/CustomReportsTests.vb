@@ -22,7 +22,7 @@ Public Class CustomReportsTests
         bal.Rows.Add(2, "600100", "Landscaping", 1, 200D)
         If Not LoggingService.LogService.IsInitialized Then LoggingService.LogService.InitSerilog("test", Function(k) Nothing)
         Dim cp As New CaliberData.ConnectionParameters("", "", AlmeVo.Enums.ConnectionTypes.Direct, New SharedObjects.Usr With {.RefID = 1})
-        Dim rpt As New Caliber.CustomReports.PELRAVEL.CustomReport(cp, 1, "Client", "Cash Flow", #1/1/2024#, #1/31/2024#, True, False, "Net Income", 0, 1, ds, AlmeVo.Enums.ReportTypes.PELRAVELCashFlow)
+        Dim rpt As New Caliber.CustomReports.PELRAVEL.CustomReport(cp, 1, "Client", "Cash Flow", #1/1/2024#, #1/31/2024#, True, False, "Net Income", 0, 1, ds, AlmeVo.Enums.ReportTypes.PELRAVELCashFlowReport)
         Dim er As String = ""
         Assert.True(rpt.RunReport(er), er)
         Dim html = rpt.ReportHTML

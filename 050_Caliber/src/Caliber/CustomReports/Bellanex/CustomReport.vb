@@ -32,9 +32,9 @@ Namespace Caliber.CustomReports.Bellanex
     End Sub
     Public Sub New(cp As CaliberData.ConnectionParameters, iClientID As Integer, sClientName As String, sReportName As String, dStartDate As Date, dEndDate As Date, bShowAccountNumber As Boolean, bZeroBalances As Boolean, sNetIncomeLabel As String, RetainedEarningsGLAccount As Integer, FYSTartMonth As Integer, dsInput As DataSet, ReportID As Integer)
         MyBase.New(cp, ReportID, AlmeVo.Enums.ReportTypes.WAYearOverYear, iClientID)
-        ' The inner report is built for ReportID 75 (BellanexBudgetComparison) or the form's BellanexCustomBudgetComparison. For any other ID mRB stays Nothing, and
+        ' The inner report is built only for ReportID 75. For any other ID mRB stays Nothing, and
         ' this object has no report to run.
-        If ReportID = 75 OrElse ReportID = AlmeVo.Enums.ReportTypes.BellanexCustomBudgetComparison Then
+        If ReportID = 75 Then
             mRB = New BellanexBudgetComparison(cp, iClientID, sClientName, ReportName, dStartDate, dEndDate, bShowAccountNumber, bZeroBalances, sNetIncomeLabel, RetainedEarningsGLAccount, FYSTartMonth, dsInput)
             MyBase.Landscape = True
         End If

@@ -68,9 +68,9 @@ Public Class CustomReport
                 ReserveGLAccountId = xNullFunctions.iNull(drSetting("Value"), 0, True)
             End If
         Next
-        ' mRB is built only for this report type (under either of its names). For any other ReportID it stays Nothing, and
+        ' mRB is built only for this report type. For any other ReportID it stays Nothing, and
         ' RunReport or RunHTMLReport will throw.
-        If ReportID = AlmeVo.Enums.ReportTypes.IxrivoCustomBalanceSheet OrElse ReportID = AlmeVo.Enums.ReportTypes.IxrivoCustomBalanceSheetReport Then
+        If ReportID = AlmeVo.Enums.ReportTypes.IxrivoCustomBalanceSheet Then
             mRB = New IxrivoCustomBalanceSheet(cp, iClientID, sClientName, ReportName, dEndDate, True, OperatingGLAccountId, ReserveGLAccountId, FYSTartMonth, dsInput, AlmeVo.Enums.ReportTypes.IxrivoCustomBalanceSheet)
         End If
 

@@ -63,34 +63,34 @@ Namespace Caliber.CustomReports.PELRAVEL
                 MyBase.Landscape = True
 
                 'Provides customizations to PELRAVEL Cash Flow Report if specified in the future. Currently only Cash Flow has a custom list created based on this report.
-            ElseIf ReportID = 66 OrElse ReportID = AlmeVo.Enums.ReportTypes.PELRAVELCashFlow Then
+            ElseIf ReportID = 66 Then
                 ' The cash flow reports leave Landscape at the base default; every other branch
                 ' sets it.
                 mRB = New PELRAVELCashFlow(_cp, iClientID, sClientName, MyBase.ReportTitle(), dStartDate, dEndDate, bShowAccountNumber, bZeroBalances, sNetIncomeLabel, RetainedEarningsGLAccount, FYSTartMonth, dsInput)
 
-            ElseIf ReportID = 118 OrElse ReportID = AlmeVo.Enums.ReportTypes.PELRAVELCashFlowByCC Then
+            ElseIf ReportID = 118 Then
                 mRB = New PELRAVELCashFlowByCC(_cp, iClientID, sClientName, MyBase.ReportTitle(), dStartDate, dEndDate, bShowAccountNumber, bZeroBalances, sNetIncomeLabel, RetainedEarningsGLAccount, FYSTartMonth, dsInput)
                 'Provides customizations to PELRAVEL Budget Projection Report if specified in the future. Currently only Budget Projection has a custom list created based on this report.
-            ElseIf ReportID = 71 OrElse ReportID = AlmeVo.Enums.ReportTypes.PELRAVELBudgetProjection Then
+            ElseIf ReportID = 71 Then
                 mRB = New PELRAVELBudgetProjectionReport(_cp, iClientID, sClientName, MyBase.ReportTitle(), dStartDate, dEndDate, bShowAccountNumber, bZeroBalances, sNetIncomeLabel, RetainedEarningsGLAccount, FYSTartMonth, dsInput)
                 MyBase.Landscape = True
 
-            ElseIf ReportID = 117 OrElse ReportID = AlmeVo.Enums.ReportTypes.PELRAVELBudgetProjectionByCC Then
+            ElseIf ReportID = 117 Then
                 mRB = New PELRAVELBudgetProjectionReportByCC(_cp, iClientID, sClientName, MyBase.ReportTitle(), dStartDate, dEndDate, bShowAccountNumber, bZeroBalances, sNetIncomeLabel, RetainedEarningsGLAccount, FYSTartMonth, dsInput)
                 MyBase.Landscape = True
 
                 'Provides customizations to PELRAVEL Budget Detail Report if specified in the future. Currently only Budget Detail has a custom list created based on this report.
-            ElseIf ReportID = 95 OrElse ReportID = AlmeVo.Enums.ReportTypes.PELRAVELBudgetDetail Then
+            ElseIf ReportID = 95 Then
                 mRB = New PELRAVELBudgetDetailReport(_cp, iClientID, sClientName, MyBase.ReportTitle(), dStartDate, dEndDate, bShowAccountNumber, bZeroBalances, sNetIncomeLabel, RetainedEarningsGLAccount, FYSTartMonth, dsInput)
                 MyBase.Landscape = True
 
-            ElseIf ReportID = 116 OrElse ReportID = AlmeVo.Enums.ReportTypes.PELRAVELBudgetDetailByCC Then
+            ElseIf ReportID = 116 Then
 
                 mRB = New PELRAVELBudgetDetailReportByCC(_cp, iClientID, sClientName, MyBase.ReportTitle(), dStartDate, dEndDate, bShowAccountNumber, bZeroBalances, sNetIncomeLabel, RetainedEarningsGLAccount, FYSTartMonth, dsInput)
                 MyBase.Landscape = True
 
                 'Provides customizations to PELRAVEL Budget Summary Report if specified in the future. Currently only Budget Summary has a custom list created based on this report.
-            ElseIf ReportID = 104 OrElse ReportID = AlmeVo.Enums.ReportTypes.PELRAVELBudgetSummary Then
+            ElseIf ReportID = 104 Then
                 mRB = New PELRAVELBudgetSummaryReport(_cp, iClientID, sClientName, MyBase.ReportTitle(), dStartDate, dEndDate, bShowAccountNumber, bZeroBalances, sNetIncomeLabel, RetainedEarningsGLAccount, FYSTartMonth, dsInput)
                 ' The summary report is the only one set to portrait.
                 MyBase.Landscape = False
