@@ -1,17 +1,19 @@
 #!/usr/bin/env bash
 # Starts the local PostgreSQL that stands in for the program's data host (stubs/OleDb/start-db.sh:
 # 127.0.0.1 only, port CALIBER_PGPORT, default 55432, database CALIBER_PGDB, default caliber) and
-# loads the data host's tables and procedures (db/schema.sql, db/procedures.sql); with "sample",
-# also the sample data (db/sample-data.sql, which first empties the tables it fills). Prints the
+# loads the data host's tables and procedures (db/schema.sql, then db/procedures/*.sql, one file for
+# each group of ../shared/procs.groups); with "sample", also the sample data (db/sample-data.sql, which
+# first empties the tables it fills). Prints the
 # setting line:   eval "$(bash db/setup.sh sample)"
 set -euo pipefail
-export PGOPTIONS="-c client_min_messages=warning"
+export PGOPTIONS="-c client_min_messages=warning -c check_function_bodies=off"
 here="$(cd "$(dirname "$0")" && pwd)"
 line="$(bash "$here/../stubs/OleDb/start-db.sh")"
 psql_args=(-h 127.0.0.1 -p "${CALIBER_PGPORT:-55432}" -U postgres -d "${CALIBER_PGDB:-caliber}" -q -v ON_ERROR_STOP=1)
 bin="$(ls -d /usr/lib/postgresql/*/bin | sort -V | tail -n 1)"
-files=("$here/schema.sql" "$here/procedures.sql")
-[ "${1:-}" = sample ] && files+=("$here/sample-data.sql")
+shopt -s nullglob
+files=("$here/schema.sql" "$here"/schema.d/*.sql "$here"/procedures/*.sql)
+[ "${1:-}" = sample ] && files+=("$here/sample-data.sql" "$here"/sample.d/*.sql)
 for f in "${files[@]}"; do
   # psql runs as the caller (or as postgres for root): the files are handed over on stdin.
   if [ "$(id -u)" = 0 ]; then runuser -u postgres -- "$bin/psql" "${psql_args[@]}" <"$f" >&2

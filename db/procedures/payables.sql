@@ -1,0 +1,5 @@
+-- The data host's stored procedures of the group 'payables' (../shared/procs.groups), as PostgreSQL
+-- functions: the OleDb stand-in sends "EXEC Name a, b" and a stored-procedure command as
+-- SELECT * FROM name(a, b), binding parameters by position; output parameters are read from the
+-- columns of the same name. Each is written from what its callers send and read. Loaded by
+-- db/setup.sh after db/schema.sql.
