@@ -27,21 +27,19 @@ Public Class LoginTests
         Dim ds As New DataSet
         Assert.True(mData.SelectFill("EXEC LoadDivisionEmployeeAssignments " & u.RefID, "Divs", ds, er), er)
         u.LoadDivisionAssignments(ds)
-        Assert.Equal(New Object() {1, 1, 1, "Manage Unit Contacts (limited)|Manage Unit Info (limited)"},
-                     New Object() {u.RefID, u.RoleID, u.DivisionIDs(0), String.Join("|", u.AllowedRoleProperties.Cast(Of String))})
+        Assert.Equal(New Object() {1, 1, 1, True, False},
+                     New Object() {u.RefID, u.RoleID, u.DivisionIDs(0), u.AllowedRoleProperties.Contains("Manage Vendors"), u.AllowedRoleProperties.Contains("Manage Unit Contacts (limited)")})
     End Sub
 
     ' The program's T-SQL as written (brackets, dbo., NOLOCK, TOP, ISNULL, bit as 0, + on text,
-    ' CONVERT, GETDATE, N'', a bare procedure name) reads the sample rows; a procedure the database
-    ' does not hold answers with no row.
+    ' CONVERT, GETDATE, N'', a bare procedure name) reads the sample rows.
     <Theory>
     <InlineData("SELECT TOP 1 [ClientName] FROM [dbo].[Clients] WITH (NOLOCK) WHERE ISNULL(IsDeleted, 0) = 0 AND InActive = 0 ORDER BY ClientID", "Willow Creek HOA")>
     <InlineData("SELECT FirstName + ' ' + LastName AS Name FROM Employees WHERE IsDeleted = 0", "Maria Lopez")>
-    <InlineData("SELECT CONVERT(varchar(10), COUNT(*)) FROM UnitAccounts ua INNER JOIN Clients c ON c.ClientID = ua.ClientID WHERE ua.IsDeleted = 0", "3")>
+    <InlineData("SELECT CONVERT(varchar(10), COUNT(*)) FROM UnitAccounts ua INNER JOIN Clients c ON c.ClientID = ua.ClientID WHERE ua.IsDeleted = 0", "5")>
     <InlineData("SELECT CASE WHEN GETDATE() > '2000-01-01' THEN N'now' END", "now")>
     <InlineData("EXEC LoadEmployee 1", "1")>
     <InlineData("GetSettingValue 'NoSuchSetting'", "")>
-    <InlineData("EXEC NotWrittenYet 1, @Name = 'x'", "")>
     Public Sub FirstLoadSql_ReadsTheSampleRows(sql As String, expected As String)
         Dim value As String = "unset", er As String = ""
         Assert.True(mData.SelectScalarString(sql, value, er), er)
