@@ -157,8 +157,8 @@ Public Class Approval
                         iNull(mApproverType) & ", " & 'ApproverType
                         iNull(mApproverID) & ", " & 'ApproverID
                         iNull(mApproverRefType) & ", " & 'ApproverRefType
-                        sNull(mApproverName) & ", " & 'ApproverName
-                        dNull(mApprovalDate) & ", " & 'ApprovalDate
+                        sNull(mApproverName, 1) & ", " & 'ApproverName
+                        dNull(mApprovalDate, 1) & ", " & 'ApprovalDate
                         iNull(mUserID) & ")" 'CreatedBy
                     ' CreatedBy comes from the UserID given to the constructor, not from any
                     ' property. On failure eMsg holds the reason and State is left as it was.

@@ -44,8 +44,19 @@ namespace System.Data.OleDb
 
         public override void ChangeDatabase(string database) => _cn.ChangeDatabase(database);
 
-        public override DbDataReader ExecuteReader(OleDbCommand command, CommandBehavior behavior) =>
-            Build(command, out _).ExecuteReader(behavior & ~(CommandBehavior.CloseConnection | CommandBehavior.SequentialAccess));
+        /// <summary>A command with output parameters (a stored procedure filling a DataSet) has its
+        /// rows read ahead, so that the outputs are set from the first row as the fill begins.</summary>
+        public override DbDataReader ExecuteReader(OleDbCommand command, CommandBehavior behavior)
+        {
+            var r = Build(command, out var outputs).ExecuteReader(behavior & ~(CommandBehavior.CloseConnection | CommandBehavior.SequentialAccess));
+            if (outputs.Count == 0) return r;
+            var tables = new List<DataTable>();
+            using (r)
+                while (!r.IsClosed) { var t = new DataTable(); t.Load(r); tables.Add(t); }
+            using (var first = new DataTableReader(tables[0]))
+                if (first.Read()) AssignOutputs(first, outputs);
+            return new DataTableReader(tables.ToArray());
+        }
 
         public override int ExecuteNonQuery(OleDbCommand command)
         {
