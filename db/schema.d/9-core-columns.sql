@@ -9,3 +9,7 @@ CREATE TABLE IF NOT EXISTS VendorAssignments (VendorID integer NOT NULL);
 ALTER TABLE VendorAssignments ADD COLUMN IF NOT EXISTS RefID integer;
 ALTER TABLE VendorAssignments ADD COLUMN IF NOT EXISTS RefType integer;
 ALTER TABLE VendorAssignments ADD COLUMN IF NOT EXISTS DoNotAllow boolean DEFAULT false;
+
+-- The account categories the chart of accounts names (LoadChartOfAccountsWithFY).
+CREATE TABLE IF NOT EXISTS AccountCategories (AcctCategoryID integer NOT NULL);
+ALTER TABLE AccountCategories ADD COLUMN IF NOT EXISTS CategoryName varchar(100);

@@ -96,8 +96,7 @@ namespace System.Data.OleDb
             if (c.CommandType == CommandType.StoredProcedure)
             {
                 cmd.CommandText = TSqlToPostgres.ProcedureCall(c.CommandText.Trim(), inputs.Select((p, i) => "@p" + i).ToArray(), ProcedureExists);
-                if (cmd.CommandText != TSqlToPostgres.EmptyResult)
-                    for (int i = 0; i < inputs.Count; i++) cmd.Parameters.Add(ToNpgsql("p" + i, inputs[i]));
+                for (int i = 0; i < inputs.Count; i++) cmd.Parameters.Add(ToNpgsql("p" + i, inputs[i]));
                 return cmd;
             }
             int marks = 0;

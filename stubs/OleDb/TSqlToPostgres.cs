@@ -9,7 +9,8 @@
 //   LEN( -> length(; @@IDENTITY and SCOPE_IDENTITY() -> lastval(); CONVERT(type, x[, style]) ->
 //   CAST(x AS type) (a date style to text through to_char); SELECT [DISTINCT] TOP n ... -> SELECT ... LIMIT n;
 //   EXEC name a, @p = b -> SELECT * FROM name(a, p => b), also a text that starts with a bare
-//   procedure name. A procedure that the database does not hold answers with an empty result.
+//   procedure name. A procedure that the database does not hold fails the call as SQL Server does
+//   (OleDbException "Could not find stored procedure 'Name'.").
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -30,9 +31,10 @@ namespace System.Data.OleDb
             public override string ToString() => Text;
         }
 
-        /// <summary>What a procedure that the database does not hold answers: no rows, under one
-        /// column that says so (a result without columns would leave a DataSet without its table).</summary>
-        public const string EmptyResult = "SELECT NULL AS procedure_not_written WHERE false";
+        /// <summary>What SQL Server answers to a call of a procedure that the database does not hold,
+        /// naming it as the call wrote it.</summary>
+        private static OleDbException NotFound(string written) =>
+            new OleDbException("Could not find stored procedure '" + string.Join(".", written.Trim().Split('.').Select(p => p.Trim().Trim('[', ']', '"'))) + "'.");
 
         private static readonly HashSet<string> StatementWords = new HashSet<string>(StringComparer.OrdinalIgnoreCase)
         {
@@ -72,7 +74,8 @@ namespace System.Data.OleDb
         public static string ProcedureCall(string name, string[] argumentNames, Func<string, bool> procedureExists)
         {
             var n = ProcedureName(name);
-            return procedureExists(n) ? "SELECT * FROM " + n + "(" + string.Join(", ", argumentNames) + ")" : EmptyResult;
+            if (!procedureExists(n)) throw NotFound(name);
+            return "SELECT * FROM " + n + "(" + string.Join(", ", argumentNames) + ")";
         }
 
         /// <summary>The name as the database holds it: no brackets or dbo., lower case.</summary>
@@ -314,7 +317,9 @@ namespace System.Data.OleDb
                 int nameEnd = n;
                 while (Next(t, nameEnd + 1) < t.Count && t[Next(t, nameEnd + 1)].IsSym(".") && Next(t, Next(t, nameEnd + 1) + 1) < t.Count)
                     nameEnd = Next(t, Next(t, nameEnd + 1) + 1);
-                var name = ProcedureName(string.Concat(t.Skip(n).Take(nameEnd - n + 1).Select(y => y.Text)));
+                var written = string.Concat(t.Skip(n).Take(nameEnd - n + 1).Select(y => y.Text));
+                var name = ProcedureName(written);
+                if (!procedureExists(name)) throw NotFound(written);
 
                 // The arguments run to ';', the end, or the next statement at this level.
                 var args = new List<List<Tok>> { new List<Tok>() };
@@ -330,23 +335,18 @@ namespace System.Data.OleDb
                 }
                 while (end > nameEnd + 1 && t[end - 1].Kind == K.Space) end--;
 
-                string call;
-                if (!procedureExists(name)) call = EmptyResult;
-                else
+                var parts = new List<string>();
+                foreach (var a in args)
                 {
-                    var parts = new List<string>();
-                    foreach (var a in args)
-                    {
-                        var sig = a.Where(y => !y.Is("OUTPUT") && !y.Is("OUT")).ToList();
-                        int f = Next(sig, 0), eq = Next(sig, f + 1);
-                        if (f >= sig.Count) continue;
-                        if (sig[f].Kind == K.Var && eq < sig.Count && sig[eq].IsSym("="))
-                            parts.Add(sig[f].Text.TrimStart('@').ToLowerInvariant() + " => " + string.Concat(sig.Skip(eq + 1).Select(y => y.Text)).Trim());
-                        else
-                            parts.Add(string.Concat(sig.Select(y => y.Text)).Trim());
-                    }
-                    call = "SELECT * FROM " + name + "(" + string.Join(", ", parts) + ")";
+                    var sig = a.Where(y => !y.Is("OUTPUT") && !y.Is("OUT")).ToList();
+                    int f = Next(sig, 0), eq = Next(sig, f + 1);
+                    if (f >= sig.Count) continue;
+                    if (sig[f].Kind == K.Var && eq < sig.Count && sig[eq].IsSym("="))
+                        parts.Add(sig[f].Text.TrimStart('@').ToLowerInvariant() + " => " + string.Concat(sig.Skip(eq + 1).Select(y => y.Text)).Trim());
+                    else
+                        parts.Add(string.Concat(sig.Select(y => y.Text)).Trim());
                 }
+                string call = "SELECT * FROM " + name + "(" + string.Join(", ", parts) + ")";
                 // The next statement may follow without ';' in T-SQL, not in PostgreSQL.
                 if (end < t.Count && Next(t, end) < t.Count && t[Next(t, end)].Kind == K.Word) call += ";";
                 t.RemoveRange(i, end - i);
