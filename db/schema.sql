@@ -300,6 +300,8 @@ ALTER TABLE Clients
   ADD COLUMN IF NOT EXISTS WorkingCapital numeric(19,4) NOT NULL DEFAULT 0,
   ADD COLUMN IF NOT EXISTS CreatedBy integer, ADD COLUMN IF NOT EXISTS DateCreated timestamp DEFAULT LOCALTIMESTAMP,
   ADD COLUMN IF NOT EXISTS LastModified timestamp, ADD COLUMN IF NOT EXISTS ModifiedBy integer;
+-- The program's own mark of an active client, which it writes when it saves a new client (Client.Save).
+ALTER TABLE Clients ADD COLUMN IF NOT EXISTS Active varchar(100);
 
 ALTER TABLE Units
   ADD COLUMN IF NOT EXISTS Address2 varchar(100), ADD COLUMN IF NOT EXISTS City varchar(50), ADD COLUMN IF NOT EXISTS State varchar(20),
