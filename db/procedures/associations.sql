@@ -392,3 +392,228 @@ RETURNS void LANGUAGE sql AS $$
   WHERE NOT i.IsDeleted AND i.UserType = 0
     AND NOT EXISTS (SELECT 1 FROM MailingMatrixSettings s WHERE s.MailingMatrixID = i.MailingMatrixID AND s.UserType = 0 AND s.RefID = $1)
 $$;
+
+-- ===== Homes and homeowner accounts =====
+
+-- The balance of a homeowner account: its transactions' signed amounts (charges +, payments -).
+CREATE OR REPLACE FUNCTION ua_balance(UnitAccountID integer, AsOf timestamp DEFAULT NULL, TAcctID integer DEFAULT NULL)
+RETURNS numeric LANGUAGE sql STABLE AS $$
+  SELECT COALESCE(sum(t.Amount), 0)::numeric(19,4) FROM ARTransactions t
+  WHERE t.UnitAccountID = $1 AND NOT t.IsDeleted AND ($2 IS NULL OR t.PostingDate < $2) AND ($3 IS NULL OR t.TAcctID = $3)
+$$;
+
+-- frmOwnerAccounts: the account's balance.
+CREATE OR REPLACE FUNCTION GetUnitAccountBalance(UnitAccountID integer)
+RETURNS TABLE (Balance numeric) LANGUAGE sql STABLE AS $$ SELECT ua_balance($1) $$;
+
+-- frmChangeOwnerWizard: the old account's balance (scalar).
+CREATE OR REPLACE FUNCTION GetCurrentUnitAccountBalance(UnitAccountID integer)
+RETURNS TABLE (Balance numeric) LANGUAGE sql STABLE AS $$ SELECT ua_balance($1) $$;
+
+-- frmChangeUnitInformation: the accounts of a home with their balances (a home with a balance
+-- may not be made inactive).
+CREATE OR REPLACE FUNCTION CanUnitBeDeactivated(UnitID integer)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, Balance numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT ua.UnitAccountID, ua.AccountNumber, ua_balance(ua.UnitAccountID) FROM UnitAccounts ua WHERE ua.UnitID = $1 AND NOT ua.IsDeleted ORDER BY ua.UnitAccountID
+$$;
+
+-- The display name of a homeowner account's primary owner.
+CREATE OR REPLACE FUNCTION ua_primary_owner_name(UnitAccountID integer)
+RETURNS varchar LANGUAGE sql STABLE AS $$
+  SELECT c.DisplayName FROM LinkContactToUnitAccount l JOIN Contacts c ON c.ContactID = l.ContactID
+  WHERE l.UnitAccountID = $1 AND NOT l.IsDeleted AND NOT c.IsDeleted ORDER BY l.IsPrimary DESC, l.IsOwner DESC, l.ContactID LIMIT 1
+$$;
+
+-- frmChangeUnitInformation: the association's other homes whose current owner has this name.
+CREATE OR REPLACE FUNCTION GetUnitsWithMatchingPrimaryOwnerDisplayName(OwnerName varchar, UnitID integer, ClientID integer)
+RETURNS TABLE (UnitID integer) LANGUAGE sql STABLE AS $$
+  SELECT DISTINCT ua.UnitID FROM UnitAccounts ua JOIN Units u ON u.UnitID = ua.UnitID AND NOT u.IsDeleted
+  WHERE ua.ClientID = $3 AND ua.UnitID <> $2 AND ua.IsCurrent AND NOT ua.IsDeleted AND ua_primary_owner_name(ua.UnitAccountID) = $1
+$$;
+
+-- frmChangeUnitInformation: the association's official city, state, zip and country; put on
+-- every home of a group, or on one home.
+CREATE OR REPLACE FUNCTION GetUnitClientAddresses(ClientID integer)
+RETURNS TABLE (ClientID integer, OfficialAddress1 varchar, OfficialCity varchar, OfficialState varchar, OfficialZip varchar, OfficialCountry varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.OfficialAddress1, c.OfficialCity, c.OfficialState, c.OfficialZip, c.OfficialCountry FROM Clients c WHERE c.ClientID = $1
+$$;
+CREATE OR REPLACE FUNCTION UpdateAllUnitsWithClientAddress(GroupID integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE Units u SET City = c.OfficialCity, State = c.OfficialState, ZipCode = c.OfficialZip, Country = c.OfficialCountry, LastModified = LOCALTIMESTAMP
+  FROM Clients c WHERE c.ClientID = u.ClientID AND u.GroupID = $1 AND NOT u.IsDeleted
+$$;
+CREATE OR REPLACE FUNCTION UpdateThisUnitWithClientAddress(UnitID integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE Units u SET City = c.OfficialCity, State = c.OfficialState, ZipCode = c.OfficialZip, Country = c.OfficialCountry, LastModified = LOCALTIMESTAMP
+  FROM Clients c WHERE c.ClientID = u.ClientID AND u.UnitID = $1
+$$;
+
+-- frmUnitDetailsNew: for each billing parameter, the total of the association's homes' values
+-- (percent parameters are to add up to 100).
+CREATE OR REPLACE FUNCTION GetClientTotalBillingParameterPercents(ClientID integer)
+RETURNS TABLE (ParameterID integer, Parameter varchar, Total numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT p.ParameterID, p.Parameter, COALESCE(sum(d.ParameterValue), 0)
+  FROM UnitBillingParameters p
+  JOIN UnitBillingParameterDetails d ON d.ParameterID = p.ParameterID
+  JOIN Units u ON u.UnitID = d.UnitID AND u.ClientID = $1 AND NOT u.IsDeleted
+  WHERE NOT p.IsDeleted GROUP BY p.ParameterID, p.Parameter ORDER BY p.ParameterID
+$$;
+
+-- frmUnitDetailsNew and the imports: a home's value of a billing parameter (added or changed).
+CREATE OR REPLACE FUNCTION SaveUnitBillingParameterValue(ParameterID integer, UnitID integer, ParameterValue numeric)
+RETURNS void LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE UnitBillingParameterDetails d SET ParameterValue = COALESCE($3, 0) WHERE d.ParameterID = $1 AND d.UnitID = $2;
+  IF NOT FOUND THEN
+    INSERT INTO UnitBillingParameterDetails (ParameterID, UnitID, ParameterValue) VALUES ($1, $2, COALESCE($3, 0));
+  END IF;
+END $$;
+
+-- frmUnitDetailsNew (rental tab): a rental home's fees, the kinds of fees, and its rental
+-- identifier, rent and owner minimum.
+CREATE OR REPLACE FUNCTION LoadRentalMgmtFees(UnitID integer)
+RETURNS TABLE (RentalFeeID integer, UnitID integer, FeeType integer, Amount numeric, MinimumAmount numeric, SystemRentalFeeTypeID integer, RentalFeeType varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT f.RentalFeeID, f.UnitID, f.FeeType, f.Amount, f.MinimumAmount, f.SystemRentalFeeTypeID, t.RentalFeeType
+  FROM RentalMgmtFees f LEFT JOIN SystemRentalFeeTypes t ON t.RentalFeeTypeID = f.SystemRentalFeeTypeID
+  WHERE f.UnitID = $1 AND NOT f.IsDeleted ORDER BY f.RentalFeeID
+$$;
+CREATE OR REPLACE FUNCTION LoadSystemRentalFeeTypes()
+RETURNS TABLE (RentalFeeTypeID integer, RentalFeeType varchar)
+LANGUAGE sql STABLE AS $$ SELECT t.RentalFeeTypeID, t.RentalFeeType FROM SystemRentalFeeTypes t WHERE NOT t.IsDeleted ORDER BY t.RentalFeeType $$;
+CREATE OR REPLACE FUNCTION SaveRentalUnitProperties(UnitID integer, RentalUnitIdentifier varchar, RentalAmount numeric, RentalMinimum numeric, UserID integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE Units SET RentalIdentifier = $2, RentalAmount = COALESCE($3, 0), RentalMinimum = COALESCE($4, 0), LastModified = LOCALTIMESTAMP, ModifiedBy = $5
+  WHERE Units.UnitID = $1
+$$;
+
+-- frmDXUnitAccountEntry: how many other accounts use this account number.
+CREATE OR REPLACE FUNCTION CheckAccountNumberUsage(AccountNumber varchar, UnitAccountID integer)
+RETURNS TABLE (Cnt integer) LANGUAGE sql STABLE AS $$
+  SELECT count(*)::integer FROM UnitAccounts ua WHERE lower(ua.AccountNumber) = lower(trim($1)) AND ua.UnitAccountID <> COALESCE($2, 0) AND NOT ua.IsDeleted
+$$;
+
+-- frmDXUnitAccountEntry: the next free account number of the association: its code, '-', and
+-- one above the highest number after its code (at least the association's minimum length, 4).
+CREATE OR REPLACE FUNCTION GetNextAvailableAccountNumber(ClientID integer, GroupID integer, UnitID integer)
+RETURNS TABLE (AccountNumber varchar) LANGUAGE sql STABLE AS $$
+  SELECT (COALESCE(NULLIF(c.ClientCode, ''), c.ClientID::text) || '-' ||
+          lpad((COALESCE((SELECT max(substring(ua.AccountNumber FROM '([0-9]+)$')::integer) FROM UnitAccounts ua WHERE ua.ClientID = c.ClientID), 0) + 1)::text,
+               GREATEST(4, c.AccountNumberMinLength), '0'))::varchar
+  FROM Clients c WHERE c.ClientID = $1
+$$;
+
+-- frmDXUnitAccountEntry: the home's other accounts stop being current on the new account's start.
+CREATE OR REPLACE FUNCTION SetAllOtherUnitAccountsNotCurrent(CurUnitAccountID integer, CurUnitID integer, NewDate timestamp)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE UnitAccounts ua SET IsCurrent = false, EndDate = COALESCE(ua.EndDate, $3), LastModified = LOCALTIMESTAMP
+  WHERE ua.UnitID = $2 AND ua.UnitAccountID <> $1 AND ua.IsCurrent AND NOT ua.IsDeleted
+$$;
+
+-- frmDXUnitAccountEntry: a warning (@Msg out) when saving would leave the home with two current
+-- accounts or with none.
+CREATE OR REPLACE FUNCTION ValidateUnitAccountCurrent(CurUnitAccountID integer, CurIsCurrent boolean, CurUnitID integer)
+RETURNS TABLE (Msg varchar) LANGUAGE sql STABLE AS $$
+  SELECT (CASE
+    WHEN COALESCE($3, 0) = 0 THEN ''
+    WHEN $2 AND EXISTS (SELECT 1 FROM UnitAccounts ua WHERE ua.UnitID = $3 AND ua.UnitAccountID <> COALESCE($1, 0) AND ua.IsCurrent AND NOT ua.IsDeleted)
+      THEN 'Account #' || (SELECT string_agg(ua.AccountNumber, ', #') FROM UnitAccounts ua WHERE ua.UnitID = $3 AND ua.UnitAccountID <> COALESCE($1, 0) AND ua.IsCurrent AND NOT ua.IsDeleted)
+           || ' is also marked as the current account of this unit.  Saving will mark it as not current.'
+    WHEN NOT $2 AND NOT EXISTS (SELECT 1 FROM UnitAccounts ua WHERE ua.UnitID = $3 AND ua.UnitAccountID <> COALESCE($1, 0) AND ua.IsCurrent AND NOT ua.IsDeleted)
+      THEN 'This unit will have no current account.'
+    ELSE '' END)::varchar
+$$;
+
+-- frmOwnerAccounts: the accounts of a home (AccountType 0 owners, 1 tenants, 2 all), current first.
+CREATE OR REPLACE FUNCTION LoadUnitAccounts(UnitID integer, AccountType integer)
+RETURNS SETOF UnitAccounts LANGUAGE sql STABLE AS $$
+  SELECT ua.* FROM UnitAccounts ua WHERE ua.UnitID = $1 AND NOT ua.IsDeleted AND ($2 IS NULL OR $2 = 2 OR ua.AccountType = $2)
+  ORDER BY ua.IsCurrent DESC, ua.StartDate DESC NULLS LAST, ua.UnitAccountID DESC
+$$;
+
+-- frmOwnerAccounts: the account's contacts and whether each is owner, occupant or third party.
+CREATE OR REPLACE FUNCTION GetLinkContactToUnitAccountForOwnerOccupantStatus(UnitAccountID integer)
+RETURNS TABLE (ContactID integer, IsOwner boolean, IsOccupant boolean, Is3rdParty boolean, IsPrimary boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT l.ContactID, l.IsOwner, l.IsOccupant, l.Is3rdParty, l.IsPrimary FROM LinkContactToUnitAccount l
+  WHERE l.UnitAccountID = $1 AND NOT l.IsDeleted ORDER BY l.IsPrimary DESC, l.ContactID
+$$;
+
+-- The association's default transaction account.
+CREATE OR REPLACE FUNCTION client_default_tacct(ClientID integer)
+RETURNS integer LANGUAGE sql STABLE AS $$
+  SELECT l.TAcctID FROM LinkClientToTransactionAccount l WHERE l.ClientID = $1 AND NOT COALESCE(l.IsDeleted, false)
+  ORDER BY COALESCE(l.IsDefault, false) DESC, l.TAcctID LIMIT 1
+$$;
+
+-- frmOwnerAccounts / frmRentalOwnerAccounts (escrow documents): the account's balance in the
+-- default transaction account before a date, and its transactions in it from that date on.
+CREATE OR REPLACE FUNCTION GetBalanceForDefaultTAcctAsOfDate(UnitAccountID integer, AsOfDate timestamp)
+RETURNS TABLE (Balance numeric) LANGUAGE sql STABLE AS $$
+  SELECT ua_balance(ua.UnitAccountID, $2, client_default_tacct(ua.ClientID)) FROM UnitAccounts ua WHERE ua.UnitAccountID = $1
+$$;
+CREATE OR REPLACE FUNCTION LoadOwnerLedgerDataForEscrowDocs(UnitAccountID integer, AsOfDate timestamp)
+RETURNS TABLE ("Posting Date" timestamp, "Posting Code" varchar, "Description" varchar, "Ref #" varchar, "Amount" numeric, "Open Amount" numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT t.PostingDate, pc.PostingCode, t.Description, t.RefNumber, t.Amount,
+         t.Amount - sign(t.Amount) * COALESCE((SELECT sum(ap.Amount) FROM AppliedPayments ap
+                                                WHERE (ap.ARTransChargeID = t.ARTransactionID OR ap.ARTransPaymentID = t.ARTransactionID)
+                                                  AND NOT COALESCE(ap.IsDeleted, false) AND NOT ap.Reversed), 0)
+  FROM ARTransactions t JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID
+  LEFT JOIN PostingCodes pc ON pc.PostingCodeID = t.PostingCodeID
+  WHERE t.UnitAccountID = $1 AND NOT t.IsDeleted AND t.PostingDate >= $2 AND t.TAcctID = client_default_tacct(ua.ClientID)
+  ORDER BY t.PostingDate, t.ARTransactionID
+$$;
+
+-- ===== Web logins of contacts =====
+
+-- ucDXContact: a contact's first / second owner portal login taken away.
+CREATE OR REPLACE FUNCTION ClearContactLogin(ContactID integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE Logins SET IsDeleted = true WHERE LoginID = (SELECT c.LoginID1 FROM Contacts c WHERE c.ContactID = $1);
+  UPDATE Contacts SET LoginID1 = NULL, LastModified = LOCALTIMESTAMP WHERE Contacts.ContactID = $1;
+$$;
+CREATE OR REPLACE FUNCTION ClearContactLogin2(ContactID integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE Logins SET IsDeleted = true WHERE LoginID = (SELECT c.LoginID2 FROM Contacts c WHERE c.ContactID = $1);
+  UPDATE Contacts SET LoginID2 = NULL, LastModified = LOCALTIMESTAMP WHERE Contacts.ContactID = $1;
+$$;
+
+-- ucDXContact: a second login for the contact (user type 24, the contact) whose ID comes back.
+CREATE OR REPLACE FUNCTION SetContactLogin2(ContactID integer, Username varchar, Password varchar)
+RETURNS TABLE (LoginID integer) LANGUAGE plpgsql AS $$
+DECLARE id integer;
+BEGIN
+  INSERT INTO Logins (Username, Password, UserType, RefID) VALUES ($2, $3, 24, $1) RETURNING Logins.LoginID INTO id;
+  UPDATE Contacts SET LoginID2 = id, LastModified = LOCALTIMESTAMP WHERE Contacts.ContactID = $1;
+  RETURN QUERY SELECT id;
+END $$;
+
+-- frmDXUnitAccountEntry / frmDXClientContact / ucDXContact: a portal login reset (RefType 24 a
+-- contact, AccountType 1 its second login, else its first; 25 a board member): the login is
+-- removed, so the user registers again.
+CREATE OR REPLACE FUNCTION ResetCaliberWebLoginAccount(RefType integer, RefID integer, AccountType integer, UserID integer)
+RETURNS void LANGUAGE plpgsql AS $$
+BEGIN
+  IF $1 = 25 THEN
+    UPDATE Logins SET IsDeleted = true WHERE LoginID = (SELECT cc.LoginID FROM ClientContacts cc WHERE cc.ClientContactID = $2);
+    UPDATE ClientContacts SET LoginID = NULL WHERE ClientContactID = $2;
+  ELSIF $3 = 1 THEN
+    UPDATE Logins SET IsDeleted = true WHERE LoginID = (SELECT c.LoginID2 FROM Contacts c WHERE c.ContactID = $2);
+    UPDATE Contacts SET LoginID2 = NULL, LastModified = LOCALTIMESTAMP, ModifiedBy = $4 WHERE ContactID = $2;
+  ELSE
+    UPDATE Logins SET IsDeleted = true WHERE LoginID = (SELECT c.LoginID1 FROM Contacts c WHERE c.ContactID = $2);
+    UPDATE Contacts SET LoginID1 = NULL, LastModified = LOCALTIMESTAMP, ModifiedBy = $4 WHERE ContactID = $2;
+  END IF;
+END $$;
+CREATE OR REPLACE FUNCTION ResetTelmeviaWebLoginAccount(RefType integer, RefID integer, AccountType integer, UserID integer)
+RETURNS void LANGUAGE sql AS $$ SELECT ResetCaliberWebLoginAccount($1, $2, $3, $4) $$;
+
+-- ucDXContact: when a login signed in.
+CREATE OR REPLACE FUNCTION GetCaliberWebLoginLog(LoginID integer)
+RETURNS TABLE (DateCreated timestamp) LANGUAGE sql STABLE AS $$
+  SELECT g.DateCreated FROM CaliberWebLoginLog g WHERE g.LoginID = $1 ORDER BY g.DateCreated DESC
+$$;

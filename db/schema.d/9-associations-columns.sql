@@ -127,3 +127,32 @@ CREATE TABLE IF NOT EXISTS Notes (NoteID serial PRIMARY KEY);
 ALTER TABLE Notes ADD COLUMN IF NOT EXISTS RefID integer NOT NULL DEFAULT 0;
 ALTER TABLE Notes ADD COLUMN IF NOT EXISTS RefType integer NOT NULL DEFAULT 0;
 ALTER TABLE Notes ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+-- Rental management fees of a rental home and the kinds of them; sign-ins on the owner portal.
+CREATE TABLE IF NOT EXISTS RentalMgmtFees (RentalFeeID serial PRIMARY KEY);
+ALTER TABLE RentalMgmtFees ADD COLUMN IF NOT EXISTS UnitID integer NOT NULL DEFAULT 0;
+ALTER TABLE RentalMgmtFees ADD COLUMN IF NOT EXISTS FeeType integer NOT NULL DEFAULT 0;
+ALTER TABLE RentalMgmtFees ADD COLUMN IF NOT EXISTS Amount numeric(19,4) NOT NULL DEFAULT 0;
+ALTER TABLE RentalMgmtFees ADD COLUMN IF NOT EXISTS MinimumAmount numeric(19,4) NOT NULL DEFAULT 0;
+ALTER TABLE RentalMgmtFees ADD COLUMN IF NOT EXISTS SystemRentalFeeTypeID integer NOT NULL DEFAULT 0;
+ALTER TABLE RentalMgmtFees ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+CREATE TABLE IF NOT EXISTS SystemRentalFeeTypes (RentalFeeTypeID serial PRIMARY KEY);
+ALTER TABLE SystemRentalFeeTypes ADD COLUMN IF NOT EXISTS RentalFeeType varchar(100);
+ALTER TABLE SystemRentalFeeTypes ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+CREATE TABLE IF NOT EXISTS CaliberWebLoginLog (ID serial PRIMARY KEY);
+ALTER TABLE CaliberWebLoginLog ADD COLUMN IF NOT EXISTS LoginID integer NOT NULL DEFAULT 0;
+ALTER TABLE CaliberWebLoginLog ADD COLUMN IF NOT EXISTS DateCreated timestamp DEFAULT LOCALTIMESTAMP;
+CREATE TABLE IF NOT EXISTS ClientContacts (ClientContactID serial PRIMARY KEY);
+ALTER TABLE ClientContacts ADD COLUMN IF NOT EXISTS LoginID integer;
+
+-- Payments applied to charges (the change of owner wizard, timelines, escrow documents).
+CREATE TABLE IF NOT EXISTS AppliedPayments (ID serial PRIMARY KEY);
+ALTER TABLE AppliedPayments ADD COLUMN IF NOT EXISTS ARTransChargeID integer;
+ALTER TABLE AppliedPayments ADD COLUMN IF NOT EXISTS ARTransPaymentID integer;
+ALTER TABLE AppliedPayments ADD COLUMN IF NOT EXISTS Amount numeric(19,4) DEFAULT 0;
+ALTER TABLE AppliedPayments ADD COLUMN IF NOT EXISTS PostingDate timestamp;
+ALTER TABLE AppliedPayments ADD COLUMN IF NOT EXISTS Reversed boolean NOT NULL DEFAULT false;
+ALTER TABLE AppliedPayments ADD COLUMN IF NOT EXISTS ReversalDate timestamp;
+ALTER TABLE AppliedPayments ADD COLUMN IF NOT EXISTS ModifiedBy integer;
+ALTER TABLE AppliedPayments ADD COLUMN IF NOT EXISTS LastModified timestamp;
+ALTER TABLE AppliedPayments ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT false;
