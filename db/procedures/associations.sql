@@ -617,3 +617,231 @@ CREATE OR REPLACE FUNCTION GetCaliberWebLoginLog(LoginID integer)
 RETURNS TABLE (DateCreated timestamp) LANGUAGE sql STABLE AS $$
   SELECT g.DateCreated FROM CaliberWebLoginLog g WHERE g.LoginID = $1 ORDER BY g.DateCreated DESC
 $$;
+
+-- ===== Rental groups: owner accounts, unit list, applicants =====
+
+-- frmRentalOwnerAccounts: the accounts of a group's homes (AccountType 2: all kinds).
+CREATE OR REPLACE FUNCTION LoadGroupUnitAccounts(GroupID integer, AccountType integer)
+RETURNS SETOF UnitAccounts LANGUAGE sql STABLE AS $$
+  SELECT ua.* FROM UnitAccounts ua LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  WHERE (ua.GroupID = $1 OR u.GroupID = $1) AND NOT ua.IsDeleted AND ($2 IS NULL OR $2 = 2 OR ua.AccountType = $2)
+  ORDER BY ua.IsCurrent DESC, ua.AccountNumber
+$$;
+
+-- frmRentalOwnerAccounts: the rental homes of a group with their current account and balance.
+CREATE OR REPLACE FUNCTION LoadRentalUnitAccounts(GroupID integer)
+RETURNS TABLE (UnitID integer, RentalIdentifier varchar, UnitAccountID integer, AccountNumber varchar, Balance numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT u.UnitID, u.RentalIdentifier, ua.UnitAccountID, ua.AccountNumber, COALESCE(ua_balance(ua.UnitAccountID), 0)
+  FROM Units u LEFT JOIN UnitAccounts ua ON ua.UnitID = u.UnitID AND ua.IsCurrent AND NOT ua.IsDeleted
+  WHERE u.GroupID = $1 AND NOT u.IsDeleted AND (u.IsHOARental OR COALESCE(u.RentalIdentifier, '') <> '')
+  ORDER BY u.RentalIdentifier, u.UnitID
+$$;
+
+-- frmRentalApplication: an applicant.
+CREATE OR REPLACE FUNCTION LoadApplicant(ApplicantID integer)
+RETURNS SETOF Applicants LANGUAGE sql STABLE AS $$ SELECT a.* FROM Applicants a WHERE a.ApplicantID = $1 $$;
+
+-- frmRentalApplication: the applicant linked to the association / group / home it applied for.
+CREATE OR REPLACE FUNCTION AddApplicantLink(ApplicantID integer, ClientID integer, GroupID integer, UnitID integer, StatusID integer, UserID integer)
+RETURNS void LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE ApplicantLinks l SET StatusID = COALESCE($5, 0), IsDeleted = false
+  WHERE l.ApplicantID = $1 AND l.ClientID = COALESCE($2, 0) AND l.GroupID = COALESCE($3, 0) AND l.UnitID = COALESCE($4, 0);
+  IF NOT FOUND THEN
+    INSERT INTO ApplicantLinks (ApplicantID, ClientID, GroupID, UnitID, StatusID, CreatedBy)
+    VALUES ($1, COALESCE($2, 0), COALESCE($3, 0), COALESCE($4, 0), COALESCE($5, 0), $6);
+  END IF;
+END $$;
+
+-- frmApplicants: the applicants linked to the selected association, group and home (0: any).
+CREATE OR REPLACE FUNCTION LoadApplicants_Toolbox(ClientID integer, GroupID integer, UnitID integer)
+RETURNS TABLE (ApplicantID integer, StatusID integer, "Client" varchar, "Group" varchar, "Unit" varchar, "Applicant" varchar, "Status" varchar,
+               "Phone" varchar, "Email" varchar, "Date Applied" timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT a.ApplicantID, l.StatusID, c.ClientName, g.GroupName, COALESCE(NULLIF(u.UnitNumber, ''), u.Address1)::varchar, a.DisplayName, s.StatusText,
+         COALESCE(NULLIF(a.CellPhone1, ''), a.HomePhone)::varchar, a.Email1, l.DateCreated
+  FROM ApplicantLinks l JOIN Applicants a ON a.ApplicantID = l.ApplicantID AND NOT a.IsDeleted
+  LEFT JOIN Clients c ON c.ClientID = l.ClientID LEFT JOIN Groups g ON g.GroupID = l.GroupID LEFT JOIN Units u ON u.UnitID = l.UnitID
+  LEFT JOIN ApplicantStatuses s ON s.ID = l.StatusID
+  WHERE NOT l.IsDeleted AND (COALESCE($1, 0) = 0 OR l.ClientID = $1) AND (COALESCE($2, 0) = 0 OR l.GroupID = $2) AND (COALESCE($3, 0) = 0 OR l.UnitID = $3)
+  ORDER BY l.DateCreated DESC, a.DisplayName
+$$;
+
+-- ===== Contacts and contact groups =====
+
+-- A contact as CommonClasses.Contact reads it, with the account, home, group and association it
+-- is linked to and its owner / occupant flags.
+CREATE OR REPLACE VIEW contact_rows AS
+  SELECT c.ContactID, c.DisplayName, ua.UnitAccountID, ua.UnitID, COALESCE(u.GroupID, ua.GroupID) AS GroupID, ua.ClientID,
+         c.Title1, COALESCE(c.FirstName1, c.FirstName) AS FirstName1, c.MiddleInitial1, COALESCE(c.LastName1, c.LastName) AS LastName1, c.Suffix1,
+         c.Title2, c.FirstName2, c.MiddleInitial2, c.LastName2, c.Suffix2, c.Entity,
+         c.SameAsUnit, c.InCareOf, c.UnitNumber, c.Address1, c.Address2, c.City, c.State, c.ZipCode, c.Country,
+         c.AllowLogIn, c.AllowLogIn2, c.LoginID1, c.LoginID2, c.OK2Email, c.SendLetter, c.dtStart, c.dtEnd, c.DOB1, c.DOB2, c.OptOut,
+         c.PreferredLanguageId, c.DOB1Set, c.DOB2Set, l.IsRenter AS Renter, l.RentalStartDate, l.RentalEndDate, c.ExternalKey,
+         l.IsOwner, l.IsOccupant, l.IsPrimary, ua.IsCurrent, ua.StartDate, ua.EndDate, c.Email1,
+         (SELECT p.Number FROM LinkPhone lp JOIN Phones p ON p.PhoneID = lp.PhoneID AND NOT p.IsDeleted
+          WHERE lp.RefType = 24 AND lp.RefID = c.ContactID ORDER BY p.IsPrimary DESC, p.PhoneID LIMIT 1) AS PrimaryPhone
+  FROM LinkContactToUnitAccount l
+  JOIN Contacts c ON c.ContactID = l.ContactID AND NOT c.IsDeleted
+  JOIN UnitAccounts ua ON ua.UnitAccountID = l.UnitAccountID AND NOT ua.IsDeleted
+  LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  WHERE NOT l.IsDeleted;
+
+-- frmDXClientContact: the association's owners (with their accounts' current flag and dates),
+-- and its occupants.
+CREATE OR REPLACE FUNCTION LoadOwnersForClientID(ClientID integer)
+RETURNS SETOF contact_rows LANGUAGE sql STABLE AS $$
+  SELECT * FROM contact_rows r WHERE r.ClientID = $1 AND (r.IsOwner OR NOT r.IsOccupant) ORDER BY r.DisplayName
+$$;
+CREATE OR REPLACE FUNCTION LoadOccupantsForClientID(ClientID integer)
+RETURNS SETOF contact_rows LANGUAGE sql STABLE AS $$
+  SELECT * FROM contact_rows r WHERE r.ClientID = $1 AND r.IsOccupant AND r.IsCurrent ORDER BY r.DisplayName
+$$;
+
+-- frmContactList / frmGroupContactList: the contacts of a group's current accounts (owners and
+-- occupants; with ShowFamilyMembers the family members too, where the program keeps them).
+CREATE OR REPLACE FUNCTION LoadContactListForGroup(GroupID integer, ShowFamilyMembers integer)
+RETURNS TABLE (ContactID integer, UnitID integer, UnitAccountID integer, FirstName varchar, LastName varchar, DisplayName varchar, Address1 varchar,
+               UnitNumber varchar, PrimaryPhone varchar, FirstEmail varchar, Type varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT r.ContactID, r.UnitID, r.UnitAccountID, r.FirstName1, r.LastName1, r.DisplayName, u.Address1, u.UnitNumber, r.PrimaryPhone, r.Email1,
+         (CASE WHEN r.IsOwner AND r.IsOccupant THEN 'Owner/Occupant' WHEN r.Renter THEN 'Renter' WHEN r.IsOccupant THEN 'Occupant' ELSE 'Owner' END)::varchar
+  FROM contact_rows r JOIN Units u ON u.UnitID = r.UnitID AND NOT u.IsDeleted
+  WHERE r.GroupID = $1 AND r.IsCurrent
+  ORDER BY r.LastName1, r.FirstName1
+$$;
+
+-- ucDXContact: the languages a contact may prefer.
+CREATE OR REPLACE FUNCTION LoadPreferredLanguages()
+RETURNS TABLE (LanguageId integer, Name varchar)
+LANGUAGE sql STABLE AS $$ SELECT l.LanguageId, l.Name FROM Languages l ORDER BY l.Name $$;
+
+-- FrmUnitAccountSelector: the association's accounts with their home and primary contact.
+CREATE OR REPLACE FUNCTION LoadAllUnitAccountsWithContactsShort(ClientID integer)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, UnitID integer, LotNumber integer, UnitNumber varchar, Address1 varchar,
+               ContactID integer, DisplayName varchar, IsCurrent boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT ua.UnitAccountID, ua.AccountNumber, u.UnitID, u.LotNumber, u.UnitNumber, u.Address1,
+         (SELECT l.ContactID FROM LinkContactToUnitAccount l WHERE l.UnitAccountID = ua.UnitAccountID AND NOT l.IsDeleted ORDER BY l.IsPrimary DESC, l.ContactID LIMIT 1),
+         ua_primary_owner_name(ua.UnitAccountID), ua.IsCurrent
+  FROM UnitAccounts ua LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  WHERE ua.ClientID = $1 AND NOT ua.IsDeleted ORDER BY ua.AccountNumber
+$$;
+
+-- frmDXClientContacts: the contact groups each of the association's board members belongs to.
+CREATE OR REPLACE FUNCTION LoadClientContactMembership(ClientID integer)
+RETURNS TABLE (ContactID integer, ContactGroupID integer, ContactGroupName varchar, Title varchar, StartDate timestamp, EndDate timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT l.ContactID, g.GroupID, g.GroupName, l.Title, l.StartDate, l.EndDate
+  FROM LinkContactToContactGroup l JOIN ContactGroups g ON g.GroupID = l.ContactGroupID AND NOT g.IsDeleted
+  WHERE g.ClientID = $1 AND NOT l.IsDeleted ORDER BY g.GroupName, l.ContactID
+$$;
+
+-- frmManageClientContactGroups: a contact group's portal features, documents and
+-- communications (cleared, then each checked one saved), and a group deleted.
+CREATE OR REPLACE FUNCTION LoadClientContactGroupFeatures(ContactGroupID integer)
+RETURNS TABLE (FeatureID integer) LANGUAGE sql STABLE AS $$ SELECT f.FeatureID FROM ClientContactGroupFeatureLinks f WHERE f.ContactGroupID = $1 ORDER BY 1 $$;
+CREATE OR REPLACE FUNCTION LoadClientContactGroupDocs(ContactGroupID integer)
+RETURNS TABLE (DocID integer) LANGUAGE sql STABLE AS $$ SELECT d.DocID FROM ClientContactGroupDocLinks d WHERE d.ContactGroupID = $1 ORDER BY 1 $$;
+CREATE OR REPLACE FUNCTION LoadClientContactGroupComms(ContactGroupID integer)
+RETURNS TABLE (CommID integer) LANGUAGE sql STABLE AS $$ SELECT c.CommID FROM ClientContactGroupCommLinks c WHERE c.ContactGroupID = $1 ORDER BY 1 $$;
+CREATE OR REPLACE FUNCTION DeleteClientContactGroupFeatureLinks(ContactGroupID integer)
+RETURNS void LANGUAGE sql AS $$ DELETE FROM ClientContactGroupFeatureLinks WHERE ContactGroupID = $1 $$;
+CREATE OR REPLACE FUNCTION DeleteClientContactGroupDocLinks(ContactGroupID integer)
+RETURNS void LANGUAGE sql AS $$ DELETE FROM ClientContactGroupDocLinks WHERE ContactGroupID = $1 $$;
+CREATE OR REPLACE FUNCTION DeleteClientContactGroupCommLinks(ContactGroupID integer)
+RETURNS void LANGUAGE sql AS $$ DELETE FROM ClientContactGroupCommLinks WHERE ContactGroupID = $1 $$;
+CREATE OR REPLACE FUNCTION SaveClientContactGroupFeatureLink(ContactGroupID integer, FeatureID integer)
+RETURNS void LANGUAGE sql AS $$ INSERT INTO ClientContactGroupFeatureLinks (ContactGroupID, FeatureID) VALUES ($1, $2) $$;
+CREATE OR REPLACE FUNCTION SaveClientContactGroupDocLink(ContactGroupID integer, DocID integer)
+RETURNS void LANGUAGE sql AS $$ INSERT INTO ClientContactGroupDocLinks (ContactGroupID, DocID) VALUES ($1, $2) $$;
+CREATE OR REPLACE FUNCTION SaveClientContactGroupCommLink(ContactGroupID integer, CommID integer)
+RETURNS void LANGUAGE sql AS $$ INSERT INTO ClientContactGroupCommLinks (ContactGroupID, CommID) VALUES ($1, $2) $$;
+CREATE OR REPLACE FUNCTION DeleteContactGroup(ContactGroupID integer, UserID integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE ContactGroups SET IsDeleted = true, LastModified = LOCALTIMESTAMP, ModifiedBy = $2 WHERE GroupID = $1;
+  UPDATE LinkContactToContactGroup SET IsDeleted = true, LastModified = LOCALTIMESTAMP, ModifiedBy = $2 WHERE ContactGroupID = $1;
+$$;
+
+-- frmManageClientContactGroup: a contact group copied to another association (added there
+-- unless it has one of that name, whose flags then follow).
+CREATE OR REPLACE FUNCTION PropagateClientContactGroup(ClientID integer, GroupName varchar, ArcCommittee boolean, IncludeInBeneficialOwnerFilings boolean, UserID integer)
+RETURNS void LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE ContactGroups g SET ArcCommittee = COALESCE($3, false), IncludeInBeneficialOwnerFilings = COALESCE($4, false), LastModified = LOCALTIMESTAMP, ModifiedBy = $5
+  WHERE g.ClientID = $1 AND lower(g.GroupName) = lower($2) AND NOT g.IsDeleted;
+  IF NOT FOUND THEN
+    INSERT INTO ContactGroups (ClientID, GroupName, ArcCommittee, IncludeInBeneficialOwnerFilings, CreatedBy) VALUES ($1, $2, COALESCE($3, false), COALESCE($4, false), $5);
+  END IF;
+END $$;
+
+-- frmDXClientContact / frmProblem / frmDelinquency / frmArchitectural: the vendors assigned to
+-- the association (VendorAssignments RefType 1), active or not.
+CREATE OR REPLACE FUNCTION LoadVendorsForClient(ClientID integer)
+RETURNS SETOF Vendors LANGUAGE sql STABLE AS $$
+  SELECT v.* FROM Vendors v
+  WHERE NOT v.IsDeleted AND EXISTS (SELECT 1 FROM VendorAssignments a WHERE a.VendorID = v.VendorID AND a.RefType = 1 AND a.RefID = $1 AND NOT COALESCE(a.DoNotAllow, false))
+  ORDER BY v.CompanyName
+$$;
+
+-- ===== Vehicles, passes / badges / keys, insurance =====
+
+-- frmVehicles: a homeowner account's vehicles.
+CREATE OR REPLACE FUNCTION LoadVehiclesForUnitAccountID(UnitAccountID integer)
+RETURNS TABLE (VehicleID integer, UnitAccountID integer, Make varchar, Model varchar, Year integer, Color varchar, License varchar, State varchar,
+               ParkingSpace varchar, Sticker varchar, ContactID integer, NameOption integer, PrimaryUserName varchar, FamilyMemberID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT v.VehicleID, v.UnitAccountID, v.Make, v.Model, v.Year, v.Color, v.License, v.State, v.ParkingSpace, v.Sticker,
+         v.ContactID, v.NameOption, v.PrimaryUserName, v.FamilyMemberID
+  FROM Vehicles v WHERE v.UnitAccountID = $1 AND NOT v.IsDeleted ORDER BY v.VehicleID
+$$;
+
+-- frmVehicleDetail: who may be a vehicle's primary user: each contact's first person (NameOption
+-- 1) and second person (2), and their family members (3).
+CREATE OR REPLACE FUNCTION LoadAllPossibleNamesFromUnitAccountID(UnitAccountID integer)
+RETURNS TABLE (ContactID integer, NameOption integer, FamilyMemberID integer, Name varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM (
+    SELECT c.ContactID, 1, 0, trim(COALESCE(c.FirstName1, c.FirstName, '') || ' ' || COALESCE(c.LastName1, c.LastName, ''))::varchar
+    FROM LinkContactToUnitAccount l JOIN Contacts c ON c.ContactID = l.ContactID AND NOT c.IsDeleted
+    WHERE l.UnitAccountID = $1 AND NOT l.IsDeleted AND COALESCE(c.FirstName1, c.FirstName, c.LastName1, c.LastName, '') <> ''
+    UNION ALL
+    SELECT c.ContactID, 2, 0, trim(COALESCE(c.FirstName2, '') || ' ' || COALESCE(NULLIF(c.LastName2, ''), c.LastName1, ''))::varchar
+    FROM LinkContactToUnitAccount l JOIN Contacts c ON c.ContactID = l.ContactID AND NOT c.IsDeleted
+    WHERE l.UnitAccountID = $1 AND NOT l.IsDeleted AND COALESCE(c.FirstName2, c.LastName2, '') <> ''
+    UNION ALL
+    SELECT f.ContactID, 3, f.FamilyMemberID, trim(COALESCE(f.FirstName, '') || ' ' || COALESCE(f.LastName, ''))::varchar
+    FROM LinkContactToUnitAccount l JOIN FamilyMembers f ON f.ContactID = l.ContactID AND NOT f.IsDeleted
+    WHERE l.UnitAccountID = $1 AND NOT l.IsDeleted) n
+  ORDER BY 1, 2, 3
+$$;
+
+-- frmPassesBadgesKeys: a homeowner account's passes, badges and keys; frmPassBadgeKeyDetail and
+-- the reports: their kinds.
+CREATE OR REPLACE FUNCTION LoadPassesBadgesKeys(UnitAccountID integer)
+RETURNS TABLE (PBKID integer, UnitAccountID integer, Type integer, TypeName varchar, IssuedDate timestamp, Expires timestamp, IssuedTo varchar,
+               SerialNumber varchar, Note text)
+LANGUAGE sql STABLE AS $$
+  SELECT p.PBKID, p.UnitAccountID, p.Type, t.PBKType, p.IssuedDate, p.Expires, p.IssuedTo, p.SerialNumber, p.Note
+  FROM PassesBadgesKeys p LEFT JOIN PassBadgeKeyTypes t ON t.TypeID = p.Type
+  WHERE p.UnitAccountID = $1 AND NOT p.IsDeleted ORDER BY p.IssuedDate DESC, p.PBKID
+$$;
+CREATE OR REPLACE FUNCTION LoadPassBadgeKeyTypes()
+RETURNS TABLE (TypeID integer, PBKType varchar)
+LANGUAGE sql STABLE AS $$ SELECT t.TypeID, t.PBKType FROM PassBadgeKeyTypes t WHERE NOT t.IsDeleted ORDER BY t.PBKType $$;
+
+-- frmInsurance / ucVendorInfo: the policies of a record (RefType 1 an association, 14 a vendor).
+CREATE OR REPLACE FUNCTION LoadInsurance(RefType integer, RefID integer)
+RETURNS TABLE (InsuranceID integer, Name varchar, RefType integer, RefID integer, InsuranceCompany varchar, PolicyNumber varchar,
+               BeginDate timestamp, ExpirationDate timestamp, Amount numeric, Deductible numeric, HoldPaymentsOnExpiration boolean,
+               InsuranceTypeID integer, InsuranceType varchar, Notes text, AgentName varchar, AgentCompanyName varchar, Address1 varchar,
+               Address2 varchar, City varchar, State varchar, ZipCode varchar, Country varchar, Phone varchar, Fax varchar, Cell varchar,
+               Email varchar, MgmtCoAdditionalInsured boolean, Resale boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT i.InsuranceID, i.Name, i.RefType, i.RefID, i.InsuranceCompany, i.PolicyNumber, i.BeginDate, i.ExpirationDate, i.Amount, i.Deductible,
+         i.HoldPaymentsOnExpiration, i.InsuranceTypeID, t.InsuranceType, i.Notes, i.AgentName, i.AgentCompanyName, i.Address1, i.Address2,
+         i.City, i.State, i.ZipCode, i.Country, i.Phone, i.Fax, i.Cell, i.Email, i.MgmtCoAdditionalInsured, i.Resale
+  FROM Insurance i LEFT JOIN InsuranceTypes t ON t.InsuranceTypeID = i.InsuranceTypeID
+  WHERE i.RefType = $1 AND i.RefID = $2 AND NOT i.IsDeleted ORDER BY i.ExpirationDate DESC NULLS LAST, i.InsuranceID
+$$;

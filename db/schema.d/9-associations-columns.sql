@@ -156,3 +156,96 @@ ALTER TABLE AppliedPayments ADD COLUMN IF NOT EXISTS ReversalDate timestamp;
 ALTER TABLE AppliedPayments ADD COLUMN IF NOT EXISTS ModifiedBy integer;
 ALTER TABLE AppliedPayments ADD COLUMN IF NOT EXISTS LastModified timestamp;
 ALTER TABLE AppliedPayments ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT false;
+
+-- What a contact row carries beside its names and address (CommonClasses.Contact).
+ALTER TABLE Contacts ADD COLUMN IF NOT EXISTS AllowLogIn boolean NOT NULL DEFAULT false;
+ALTER TABLE Contacts ADD COLUMN IF NOT EXISTS AllowLogIn2 boolean NOT NULL DEFAULT false;
+ALTER TABLE Contacts ADD COLUMN IF NOT EXISTS OK2Email boolean NOT NULL DEFAULT false;
+ALTER TABLE Contacts ADD COLUMN IF NOT EXISTS SendLetter boolean NOT NULL DEFAULT true;
+ALTER TABLE Contacts ADD COLUMN IF NOT EXISTS OptOut boolean NOT NULL DEFAULT false;
+ALTER TABLE Contacts ADD COLUMN IF NOT EXISTS PreferredLanguageId integer;
+ALTER TABLE Contacts ADD COLUMN IF NOT EXISTS DOB1Set boolean NOT NULL DEFAULT false;
+ALTER TABLE Contacts ADD COLUMN IF NOT EXISTS DOB2Set boolean NOT NULL DEFAULT false;
+ALTER TABLE LinkContactToUnitAccount ADD COLUMN IF NOT EXISTS RentalStartDate timestamp;
+ALTER TABLE LinkContactToUnitAccount ADD COLUMN IF NOT EXISTS RentalEndDate timestamp;
+-- Phone numbers linked to records (RefType 24 a contact) and the preferred languages.
+CREATE TABLE IF NOT EXISTS Phones (PhoneID serial PRIMARY KEY);
+ALTER TABLE Phones ADD COLUMN IF NOT EXISTS Number varchar(30);
+ALTER TABLE Phones ADD COLUMN IF NOT EXISTS IsPrimary boolean NOT NULL DEFAULT false;
+ALTER TABLE Phones ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+CREATE TABLE IF NOT EXISTS LinkPhone (PhoneID integer NOT NULL);
+ALTER TABLE LinkPhone ADD COLUMN IF NOT EXISTS RefID integer NOT NULL DEFAULT 0;
+ALTER TABLE LinkPhone ADD COLUMN IF NOT EXISTS RefType integer NOT NULL DEFAULT 0;
+CREATE TABLE IF NOT EXISTS Languages (LanguageId serial PRIMARY KEY);
+ALTER TABLE Languages ADD COLUMN IF NOT EXISTS Name varchar(100);
+-- Board members and other association contacts.
+ALTER TABLE ClientContacts ADD COLUMN IF NOT EXISTS ClientID integer NOT NULL DEFAULT 0;
+ALTER TABLE ClientContacts ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+-- Vehicles of a homeowner account (the primary user: a contact's first or second name, or a
+-- family member), its passes, badges and keys and their kinds.
+CREATE TABLE IF NOT EXISTS Vehicles (VehicleID serial PRIMARY KEY);
+ALTER TABLE Vehicles ADD COLUMN IF NOT EXISTS UnitAccountID integer NOT NULL DEFAULT 0;
+ALTER TABLE Vehicles ADD COLUMN IF NOT EXISTS ContactID integer NOT NULL DEFAULT 0;
+ALTER TABLE Vehicles ADD COLUMN IF NOT EXISTS NameOption integer NOT NULL DEFAULT 0;
+ALTER TABLE Vehicles ADD COLUMN IF NOT EXISTS FamilyMemberID integer NOT NULL DEFAULT 0;
+ALTER TABLE Vehicles ADD COLUMN IF NOT EXISTS PrimaryUserName varchar(200);
+ALTER TABLE Vehicles ADD COLUMN IF NOT EXISTS Make varchar(100);
+ALTER TABLE Vehicles ADD COLUMN IF NOT EXISTS Model varchar(100);
+ALTER TABLE Vehicles ADD COLUMN IF NOT EXISTS Year integer NOT NULL DEFAULT 0;
+ALTER TABLE Vehicles ADD COLUMN IF NOT EXISTS Color varchar(50);
+ALTER TABLE Vehicles ADD COLUMN IF NOT EXISTS License varchar(50);
+ALTER TABLE Vehicles ADD COLUMN IF NOT EXISTS State varchar(50);
+ALTER TABLE Vehicles ADD COLUMN IF NOT EXISTS ParkingSpace varchar(50);
+ALTER TABLE Vehicles ADD COLUMN IF NOT EXISTS Sticker varchar(50);
+ALTER TABLE Vehicles ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+CREATE TABLE IF NOT EXISTS FamilyMembers (FamilyMemberID serial PRIMARY KEY);
+ALTER TABLE FamilyMembers ADD COLUMN IF NOT EXISTS ContactID integer NOT NULL DEFAULT 0;
+ALTER TABLE FamilyMembers ADD COLUMN IF NOT EXISTS FirstName varchar(50);
+ALTER TABLE FamilyMembers ADD COLUMN IF NOT EXISTS LastName varchar(50);
+ALTER TABLE FamilyMembers ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+CREATE TABLE IF NOT EXISTS PassesBadgesKeys (PBKID serial PRIMARY KEY);
+ALTER TABLE PassesBadgesKeys ADD COLUMN IF NOT EXISTS UnitAccountID integer NOT NULL DEFAULT 0;
+ALTER TABLE PassesBadgesKeys ADD COLUMN IF NOT EXISTS Type integer NOT NULL DEFAULT 0;
+ALTER TABLE PassesBadgesKeys ADD COLUMN IF NOT EXISTS IssuedDate timestamp;
+ALTER TABLE PassesBadgesKeys ADD COLUMN IF NOT EXISTS Expires timestamp;
+ALTER TABLE PassesBadgesKeys ADD COLUMN IF NOT EXISTS IssuedTo varchar(255);
+ALTER TABLE PassesBadgesKeys ADD COLUMN IF NOT EXISTS SerialNumber varchar(200);
+ALTER TABLE PassesBadgesKeys ADD COLUMN IF NOT EXISTS Note text;
+ALTER TABLE PassesBadgesKeys ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+CREATE TABLE IF NOT EXISTS PassBadgeKeyTypes (TypeID serial PRIMARY KEY);
+ALTER TABLE PassBadgeKeyTypes ADD COLUMN IF NOT EXISTS PBKType varchar(100);
+ALTER TABLE PassBadgeKeyTypes ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+-- Insurance policies of an association, a vendor or a home (RefType, RefID) and their kinds.
+CREATE TABLE IF NOT EXISTS Insurance (InsuranceID serial PRIMARY KEY);
+ALTER TABLE Insurance ADD COLUMN IF NOT EXISTS Name varchar(200);
+ALTER TABLE Insurance ADD COLUMN IF NOT EXISTS RefType integer NOT NULL DEFAULT 0;
+ALTER TABLE Insurance ADD COLUMN IF NOT EXISTS RefID integer NOT NULL DEFAULT 0;
+ALTER TABLE Insurance ADD COLUMN IF NOT EXISTS InsuranceCompany varchar(200);
+ALTER TABLE Insurance ADD COLUMN IF NOT EXISTS PolicyNumber varchar(100);
+ALTER TABLE Insurance ADD COLUMN IF NOT EXISTS BeginDate timestamp;
+ALTER TABLE Insurance ADD COLUMN IF NOT EXISTS ExpirationDate timestamp;
+ALTER TABLE Insurance ADD COLUMN IF NOT EXISTS Amount numeric(19,4) NOT NULL DEFAULT 0;
+ALTER TABLE Insurance ADD COLUMN IF NOT EXISTS Deductible numeric(19,4) NOT NULL DEFAULT 0;
+ALTER TABLE Insurance ADD COLUMN IF NOT EXISTS HoldPaymentsOnExpiration boolean NOT NULL DEFAULT false;
+ALTER TABLE Insurance ADD COLUMN IF NOT EXISTS InsuranceTypeID integer NOT NULL DEFAULT 0;
+ALTER TABLE Insurance ADD COLUMN IF NOT EXISTS Notes text;
+ALTER TABLE Insurance ADD COLUMN IF NOT EXISTS AgentName varchar(100);
+ALTER TABLE Insurance ADD COLUMN IF NOT EXISTS AgentCompanyName varchar(100);
+ALTER TABLE Insurance ADD COLUMN IF NOT EXISTS Address1 varchar(200);
+ALTER TABLE Insurance ADD COLUMN IF NOT EXISTS Address2 varchar(200);
+ALTER TABLE Insurance ADD COLUMN IF NOT EXISTS City varchar(50);
+ALTER TABLE Insurance ADD COLUMN IF NOT EXISTS State varchar(50);
+ALTER TABLE Insurance ADD COLUMN IF NOT EXISTS ZipCode varchar(50);
+ALTER TABLE Insurance ADD COLUMN IF NOT EXISTS Country varchar(50);
+ALTER TABLE Insurance ADD COLUMN IF NOT EXISTS Phone varchar(50);
+ALTER TABLE Insurance ADD COLUMN IF NOT EXISTS Fax varchar(50);
+ALTER TABLE Insurance ADD COLUMN IF NOT EXISTS Cell varchar(50);
+ALTER TABLE Insurance ADD COLUMN IF NOT EXISTS Email varchar(100);
+ALTER TABLE Insurance ADD COLUMN IF NOT EXISTS MgmtCoAdditionalInsured boolean NOT NULL DEFAULT false;
+ALTER TABLE Insurance ADD COLUMN IF NOT EXISTS Resale boolean NOT NULL DEFAULT false;
+ALTER TABLE Insurance ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+CREATE TABLE IF NOT EXISTS InsuranceTypes (InsuranceTypeID serial PRIMARY KEY);
+ALTER TABLE InsuranceTypes ADD COLUMN IF NOT EXISTS InsuranceType varchar(100);
+ALTER TABLE InsuranceTypes ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
