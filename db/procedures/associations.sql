@@ -845,3 +845,78 @@ LANGUAGE sql STABLE AS $$
   FROM Insurance i LEFT JOIN InsuranceTypes t ON t.InsuranceTypeID = i.InsuranceTypeID
   WHERE i.RefType = $1 AND i.RefID = $2 AND NOT i.IsDeleted ORDER BY i.ExpirationDate DESC NULLS LAST, i.InsuranceID
 $$;
+
+-- ===== Multiple-unit owners =====
+
+-- frmMultipleUnitOwners: the association's owners of several homes.
+CREATE OR REPLACE FUNCTION LoadMultiUnitOwners(ClientID integer)
+RETURNS TABLE (MUOID integer, ClientID integer, Name varchar, Description text)
+LANGUAGE sql STABLE AS $$
+  SELECT m.MUOID, m.ClientID, m.Name, m.Description FROM MultiUnitOwners m WHERE m.ClientID = $1 AND NOT m.IsDeleted ORDER BY m.Name
+$$;
+-- frmMUO: the home of an account; the current account of a home.
+CREATE OR REPLACE FUNCTION GetUnitIDFromUnitAccountID(UnitAccountID integer)
+RETURNS TABLE (UnitID integer) LANGUAGE sql STABLE AS $$ SELECT ua.UnitID FROM UnitAccounts ua WHERE ua.UnitAccountID = $1 $$;
+CREATE OR REPLACE FUNCTION GetCurrentUnitAccountIDFromUnitID(UnitID integer)
+RETURNS TABLE (UnitAccountID integer) LANGUAGE sql STABLE AS $$ SELECT g.UnitAccountID FROM GetUnitAccountFromUnitID($1) g $$;
+
+-- ===== Chart of accounts entry (frmAccount, frmCDAccount, frmChartofAccounts) =====
+
+-- How many other accounts of the association carry this account number.
+CREATE OR REPLACE FUNCTION CheckForGLDuplications(AccountNumber varchar, ClientID integer, AccountID integer)
+RETURNS TABLE (Cnt integer) LANGUAGE sql STABLE AS $$
+  SELECT count(*)::integer FROM Accounts a WHERE a.ClientID = $2 AND trim(a.AccountNumber) = trim($1) AND a.AccountID <> COALESCE($3, 0) AND NOT a.IsDeleted
+$$;
+-- The accounts that may be this account's parent (not itself, not its own sub-accounts).
+CREATE OR REPLACE FUNCTION LoadParentAccounts(ClientID integer, AccountID integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AcctCategoryID integer, AccountTypeID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.AccountNumber, a.AccountName, a.AcctCategoryID, a.AccountTypeID FROM Accounts a
+  WHERE a.ClientID = $1 AND NOT a.IsDeleted AND a.AccountID <> COALESCE($2, 0) AND (COALESCE($2, 0) = 0 OR a.ParentID <> $2)
+  ORDER BY a.AccountNumber
+$$;
+-- The account categories of the association (and those of every association).
+CREATE OR REPLACE FUNCTION LoadAccountCategories(ClientID integer)
+RETURNS TABLE (AcctCategoryID integer, ClientID integer, CategoryName varchar, DisplayOrder integer)
+LANGUAGE sql STABLE AS $$
+  SELECT c.AcctCategoryID, c.ClientID, c.CategoryName, c.DisplayOrder FROM AccountCategories c
+  WHERE (c.ClientID = $1 OR c.ClientID = 0) AND NOT c.IsDeleted ORDER BY c.DisplayOrder, c.CategoryName
+$$;
+-- How many accounts other than this one use a category; a category deleted (its accounts lose it).
+CREATE OR REPLACE FUNCTION GetAccountCategoryUseCount(AcctCategoryID integer, AccountID integer)
+RETURNS TABLE (Cnt integer) LANGUAGE sql STABLE AS $$
+  SELECT count(*)::integer FROM Accounts a WHERE a.AcctCategoryID = $1 AND a.AccountID <> COALESCE($2, 0) AND NOT a.IsDeleted
+$$;
+CREATE OR REPLACE FUNCTION DeleteAccountCategory(AcctCategoryID integer, UserID integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE Accounts SET AcctCategoryID = 0, LastModified = LOCALTIMESTAMP, ModifiedBy = $2 WHERE AcctCategoryID = $1;
+  UPDATE AccountCategories SET IsDeleted = true, LastModified = LOCALTIMESTAMP, ModifiedBy = $2 WHERE AcctCategoryID = $1;
+$$;
+-- The kinds of accounts.
+CREATE OR REPLACE FUNCTION LoadAccountTypes()
+RETURNS TABLE (AccountTypeID integer, AccountType varchar, DebitPositive boolean, DisplayOrder integer)
+LANGUAGE sql STABLE AS $$ SELECT t.AccountTypeID, t.AccountType, t.DebitPositive, t.DisplayOrder FROM AccountTypes t ORDER BY t.DisplayOrder, t.AccountTypeID $$;
+-- What still uses an account: posting codes, other associations' charts (same number), budget
+-- lines and sub-accounts.
+CREATE OR REPLACE FUNCTION GetUsedAccountValues(ClientID integer, AccountID integer)
+RETURNS TABLE (COACount integer, PCCount integer, BudgCount integer, SubAccountCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT (SELECT count(*)::integer FROM Accounts o JOIN Accounts a ON a.AccountID = $2 WHERE o.AccountNumber = a.AccountNumber AND o.ClientID <> a.ClientID AND NOT o.IsDeleted),
+         (SELECT count(*)::integer FROM PostingCodes p WHERE (p.DebitGLAcctID = $2 OR p.CreditGLAcctID = $2) AND NOT p.IsDeleted),
+         (SELECT count(*)::integer FROM BudgetItems b WHERE b.AccountID = $2),
+         (SELECT count(*)::integer FROM Accounts s WHERE s.ParentID = $2 AND NOT s.IsDeleted)
+$$;
+-- The next check number of a bank account in a series: one above the highest written in the
+-- series, and not below the starting number.
+CREATE OR REPLACE FUNCTION GetNextCheckNumBySeries(ClientID integer, AccountID integer, CheckNumberSeries integer, StartingCheckNumber integer)
+RETURNS TABLE (NextCheckNumber varchar) LANGUAGE sql STABLE AS $$
+  SELECT GREATEST(COALESCE($4, 1), COALESCE((SELECT max(substring(p.CheckNumber FROM '^[0-9]+')::bigint) + 1 FROM Payments p
+                                              WHERE p.AccountID = $2 AND p.CheckNumberSeries = COALESCE($3, 0) AND NOT p.IsDeleted), 0))::varchar
+$$;
+-- Rental.Unit.TransactionAccount / frmAccount / frmRemitFundsForRentalOwners: the association's
+-- AP basis and AP GL account.
+CREATE OR REPLACE FUNCTION GetClientAccountingSettings(ClientID integer)
+RETURNS TABLE (ClientID integer, ARBasis integer, APBasis integer, APGLAccountID integer, RetainedEarningsGLAccountID integer, FYStartMonth integer)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ARBasis, c.APBasis, c.APGLAccountID, c.RetainedEarningsGLAccountID, c.FYStartMonth FROM Clients c WHERE c.ClientID = $1
+$$;

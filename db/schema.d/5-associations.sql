@@ -4,6 +4,25 @@
 -- program's SQL and the objects that load and save them read and write. Loaded by db/setup.sh after
 -- db/schema.sql.
 
+-- Four tables first stood here in another form (other keys and columns); a database that holds
+-- that form gets them anew.
+DO $$
+BEGIN
+  IF EXISTS (SELECT 1 FROM information_schema.columns WHERE table_schema = current_schema() AND table_name = 'applicantstatuses' AND column_name = 'status') THEN
+    DROP TABLE ApplicantStatuses CASCADE;
+  END IF;
+  IF EXISTS (SELECT 1 FROM information_schema.tables WHERE table_schema = current_schema() AND table_name = 'applicants')
+     AND NOT EXISTS (SELECT 1 FROM information_schema.columns WHERE table_schema = current_schema() AND table_name = 'applicants' AND column_name = 'yardfront') THEN
+    DROP TABLE Applicants CASCADE;
+  END IF;
+  IF EXISTS (SELECT 1 FROM information_schema.columns WHERE table_schema = current_schema() AND table_name = 'contactgroups' AND column_name = 'contactgroupid') THEN
+    DROP TABLE ContactGroups CASCADE;
+  END IF;
+  IF EXISTS (SELECT 1 FROM information_schema.columns WHERE table_schema = current_schema() AND table_name = 'linkcontacttocontactgroup' AND column_name = 'contacttype') THEN
+    DROP TABLE LinkContactToContactGroup CASCADE;
+  END IF;
+END $$;
+
 -- A custom field's value on a record (RefType an ObjectTypes value: 1 client, 3 unit, 13 unit
 -- account, 24 contact; CFID the CFTypes row).
 CREATE TABLE IF NOT EXISTS CFData (
@@ -241,6 +260,49 @@ CREATE TABLE IF NOT EXISTS Applicants (
   Weight2 integer,
   WorkPhone varchar(255),
   ZipCode varchar(255),
+  Apartment boolean NOT NULL DEFAULT false,
+  Bathrooms1 boolean NOT NULL DEFAULT false,
+  Bathrooms1andHalf boolean NOT NULL DEFAULT false,
+  Bathrooms2 boolean NOT NULL DEFAULT false,
+  Bathrooms3 boolean NOT NULL DEFAULT false,
+  Bedrooms1 boolean NOT NULL DEFAULT false,
+  Bedrooms2 boolean NOT NULL DEFAULT false,
+  Bedrooms3 boolean NOT NULL DEFAULT false,
+  Bedrooms4 boolean NOT NULL DEFAULT false,
+  Condo boolean NOT NULL DEFAULT false,
+  Duplex boolean NOT NULL DEFAULT false,
+  EmergencyContactAddress varchar(255),
+  EmergencyContactCellPhone varchar(255),
+  EmergencyContactCity varchar(255),
+  EmergencyContactHomePhone varchar(255),
+  EmergencyContactName varchar(255),
+  EmergencyContactRelationship varchar(255),
+  EmergencyContactState varchar(255),
+  EmergencyContactWorkPhone varchar(255),
+  EmergencyContactZipCode varchar(255),
+  EntryAffidavitChild boolean NOT NULL DEFAULT false,
+  EntryAffidavitParent boolean NOT NULL DEFAULT false,
+  EntryAffidavitPerson boolean NOT NULL DEFAULT false,
+  EntryAffidavitSpouse boolean NOT NULL DEFAULT false,
+  Gym boolean NOT NULL DEFAULT false,
+  Parking1 boolean NOT NULL DEFAULT false,
+  Parking2 boolean NOT NULL DEFAULT false,
+  Parking3 boolean NOT NULL DEFAULT false,
+  ParkingTypeCarport boolean NOT NULL DEFAULT false,
+  ParkingTypeGarage boolean NOT NULL DEFAULT false,
+  PoolCommunity boolean NOT NULL DEFAULT false,
+  PoolPrivate boolean NOT NULL DEFAULT false,
+  SelfReferredSourceInfo varchar(255),
+  SelfReferredSourceType integer,
+  SingleFamily boolean NOT NULL DEFAULT false,
+  SpaCommunity boolean NOT NULL DEFAULT false,
+  SpaPrivate boolean NOT NULL DEFAULT false,
+  Studio boolean NOT NULL DEFAULT false,
+  Townhome boolean NOT NULL DEFAULT false,
+  Transient boolean NOT NULL DEFAULT false,
+  YardBack boolean NOT NULL DEFAULT false,
+  YardFenced boolean NOT NULL DEFAULT false,
+  YardFront boolean NOT NULL DEFAULT false,
   CreatedBy integer, DateCreated timestamp DEFAULT LOCALTIMESTAMP, LastModified timestamp, ModifiedBy integer,
   IsDeleted boolean NOT NULL DEFAULT false
 );

@@ -249,3 +249,28 @@ ALTER TABLE Insurance ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAUL
 CREATE TABLE IF NOT EXISTS InsuranceTypes (InsuranceTypeID serial PRIMARY KEY);
 ALTER TABLE InsuranceTypes ADD COLUMN IF NOT EXISTS InsuranceType varchar(100);
 ALTER TABLE InsuranceTypes ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+-- Owners of several homes in an association and the accounts they hold.
+CREATE TABLE IF NOT EXISTS MultiUnitOwners (MUOID serial PRIMARY KEY);
+ALTER TABLE MultiUnitOwners ADD COLUMN IF NOT EXISTS ClientID integer NOT NULL DEFAULT 0;
+ALTER TABLE MultiUnitOwners ADD COLUMN IF NOT EXISTS Name varchar(200);
+ALTER TABLE MultiUnitOwners ADD COLUMN IF NOT EXISTS Description text;
+ALTER TABLE MultiUnitOwners ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+CREATE TABLE IF NOT EXISTS LinkMultiUnitOwnerToUnitAccount (MUOID integer NOT NULL);
+ALTER TABLE LinkMultiUnitOwnerToUnitAccount ADD COLUMN IF NOT EXISTS UnitAccountID integer NOT NULL DEFAULT 0;
+
+-- Chart of accounts categories; checks written on a bank account; budget lines on accounts.
+CREATE TABLE IF NOT EXISTS AccountCategories (AcctCategoryID serial PRIMARY KEY);
+ALTER TABLE AccountCategories ADD COLUMN IF NOT EXISTS ClientID integer NOT NULL DEFAULT 0;
+ALTER TABLE AccountCategories ADD COLUMN IF NOT EXISTS CategoryName varchar(100);
+ALTER TABLE AccountCategories ADD COLUMN IF NOT EXISTS DisplayOrder integer NOT NULL DEFAULT 0;
+ALTER TABLE AccountCategories ADD COLUMN IF NOT EXISTS LastModified timestamp;
+ALTER TABLE AccountCategories ADD COLUMN IF NOT EXISTS ModifiedBy integer;
+ALTER TABLE AccountCategories ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+CREATE TABLE IF NOT EXISTS Payments (PaymentID serial PRIMARY KEY);
+ALTER TABLE Payments ADD COLUMN IF NOT EXISTS AccountID integer NOT NULL DEFAULT 0;
+ALTER TABLE Payments ADD COLUMN IF NOT EXISTS CheckNumber varchar(20);
+ALTER TABLE Payments ADD COLUMN IF NOT EXISTS CheckNumberSeries integer NOT NULL DEFAULT 0;
+ALTER TABLE Payments ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+CREATE TABLE IF NOT EXISTS BudgetItems (BudgetItemID serial PRIMARY KEY);
+ALTER TABLE BudgetItems ADD COLUMN IF NOT EXISTS AccountID integer NOT NULL DEFAULT 0;
