@@ -1,0 +1,239 @@
+-- Tables of the group 'payments' (deposits, lockbox, ACH, delinquency, interest), in their plainest
+-- working form: the columns that the program's SQL strings, objects and the group's procedures
+-- (db/procedures/payments.sql) read and write. Loaded by db/setup.sh after db/schema.sql.
+
+-- Deposit registers (frmDepositsViewer, frmDepositItems, CreateNewDepositRegister, LoadDeposits).
+-- BankAccountID is the bank's GL account (Accounts.AccountID).
+CREATE TABLE IF NOT EXISTS Deposits (
+  DepositID serial PRIMARY KEY,
+  ClientID integer NOT NULL DEFAULT 0,
+  BankAccountID integer NOT NULL DEFAULT 0,
+  UserID integer,
+  IsOpen boolean NOT NULL DEFAULT true,
+  OpenDate timestamp DEFAULT LOCALTIMESTAMP,
+  DepositDate timestamp,
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP,
+  CreatedBy integer,
+  LastModified timestamp,
+  ModifiedBy integer,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+-- The items of a register (Common_Objects.DepositItem; SaveDepositItem, LoadDepositItems).
+CREATE TABLE IF NOT EXISTS DepositItems (
+  DepositItemID serial PRIMARY KEY,
+  DepositID integer NOT NULL DEFAULT 0,
+  GLTransactionID integer,
+  Amount numeric(19,4) NOT NULL DEFAULT 0,
+  Payer varchar(100),
+  CheckNumber varchar(20),
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP,
+  CreatedBy integer,
+  LastModified timestamp,
+  ModifiedBy integer,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+-- Payers of other deposits (frmOtherDeposits).
+CREATE TABLE IF NOT EXISTS OtherDepositPayers (
+  PayerID serial PRIMARY KEY,
+  Payer varchar(100),
+  ClientID integer,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+-- A bank's daily batch of lockbox, transaction and statement data (Common_Objects.BankBatch).
+CREATE TABLE IF NOT EXISTS BankBatches (
+  BankBatchID serial PRIMARY KEY,
+  BankID integer,
+  BatchDate timestamp,
+  Source varchar(50),
+  Success boolean NOT NULL DEFAULT false,
+  LockboxSuccess boolean NOT NULL DEFAULT false,
+  TransactionSuccess boolean NOT NULL DEFAULT false,
+  StatementAlertSent boolean NOT NULL DEFAULT false,
+  PaymentCount integer DEFAULT 0,
+  CheckCount integer DEFAULT 0,
+  LockboxCheckCount integer DEFAULT 0,
+  TransactionCount integer DEFAULT 0,
+  StatementCount integer DEFAULT 0,
+  AttributeDataCount integer DEFAULT 0,
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP
+);
+
+-- Lockbox report documents of a bank's files (AutomatedBankingIntegration).
+CREATE TABLE IF NOT EXISTS LockboxReports (
+  ReportID serial PRIMARY KEY,
+  LockboxFileID integer,
+  BankID integer,
+  BankDataSource varchar(100),
+  ClientID integer,
+  TransCount integer DEFAULT 0,
+  DocBLOB bytea,
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+CREATE TABLE IF NOT EXISTS LinkBankBatchToLockboxFile (
+  LBFileID integer,
+  BBID integer
+);
+
+-- NACHA batches of homeowner payments (ACHFileGeneration, frmACHPendingBatches).
+CREATE TABLE IF NOT EXISTS ACHBatch (
+  ACHBatchID serial PRIMARY KEY,
+  ACHBatchName varchar(255),
+  ACHBatchDate timestamp,
+  ACHReverseFileDate timestamp,
+  ACHFileTime varchar(20),
+  BankID integer,
+  Committed boolean NOT NULL DEFAULT false,
+  CreatedBy integer,
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+CREATE TABLE IF NOT EXISTS ACHBatchPayments (
+  ACHBatchPaymentID serial PRIMARY KEY,
+  ACHBatchID integer,
+  AccountingBasis integer,
+  PostingCodeID integer,
+  PostingDate timestamp,
+  ARTransactionID integer,
+  Amount numeric(19,4) DEFAULT 0,
+  Description varchar(255),
+  UnitAccountID integer,
+  TAcctID integer,
+  ClientID integer,
+  PaymentPlanID integer,
+  ACHPaymentPlanID integer,
+  ACHDefinitionID integer,
+  CostCenterID integer,
+  Committed boolean NOT NULL DEFAULT false,
+  CreatedBy integer,
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+-- Outgoing (vendor) ACH batches.
+CREATE TABLE IF NOT EXISTS PaymentACHBatch (
+  ACHBatchID serial PRIMARY KEY,
+  ACHBatchName varchar(255),
+  ACHBatchDate timestamp,
+  ACHReverseFileDate timestamp,
+  ACHFileTime varchar(20),
+  BankID integer,
+  Committed boolean NOT NULL DEFAULT false,
+  CreatedBy integer,
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+CREATE TABLE IF NOT EXISTS PaymentACHBatchItems (
+  ACHBatchItemID serial PRIMARY KEY,
+  ACHBatchID integer,
+  PaymentID integer,
+  PayeeID integer,
+  PayeeType integer,
+  ClientID integer,
+  Amount numeric(19,4) DEFAULT 0,
+  Committed boolean NOT NULL DEFAULT false,
+  CreatedBy integer,
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+-- Posting codes and transaction accounts an ACH payment plan pays (ACHFileGeneration).
+CREATE TABLE IF NOT EXISTS LinkPostingCodeToPaymentPlan (
+  ACHPaymentPlanID integer,
+  PostingCodeID integer
+);
+
+CREATE TABLE IF NOT EXISTS LinkTAcctToPaymentPlan (
+  ACHPaymentPlanID integer,
+  TAcctID integer
+);
+
+-- Delinquency print posts (frmDelinquencyList: UploadObject into Blob).
+CREATE TABLE IF NOT EXISTS DelinquencyPosts (
+  PostID serial PRIMARY KEY,
+  Blob bytea,
+  CreatedBy integer,
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP
+);
+
+-- A client's fee overrides of a delinquency stage (frmConfigDelinquencyStageOverride).
+CREATE TABLE IF NOT EXISTS DelinquencyStageFeeOverrides (
+  OverrideID serial PRIMARY KEY,
+  ClientID integer,
+  FeeID integer,
+  StageID integer,
+  Amount numeric(19,4),
+  Percentage numeric(19,4),
+  Included boolean NOT NULL DEFAULT true,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+-- Coupons queued for output (SaveQueuedCoupon, LoadClientQueueCouponData, ClientCouponOutput).
+CREATE TABLE IF NOT EXISTS CouponQueue (
+  ID serial PRIMARY KEY,
+  ClientID integer,
+  UnitAccountID integer,
+  Output boolean NOT NULL DEFAULT false,
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP,
+  CreatedBy integer,
+  LastModified timestamp,
+  ModifiedBy integer,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+-- Posting codes an interest or late-fee process charges on (InterestProcess, LateFeeProcess).
+CREATE TABLE IF NOT EXISTS InterestProcess_PostingCodes (
+  InterestProcessID integer,
+  PostingCodeID integer
+);
+
+CREATE TABLE IF NOT EXISTS LateFeeProcess_PostingCodes (
+  LateFeeProcessID integer,
+  PostingCodeID integer
+);
+
+CREATE TABLE IF NOT EXISTS LinkInterestProcessToInterestRunProcess (
+  ProcessID integer,
+  RunProcessID integer
+);
+
+-- A client's posting codes for a delinquency fee type or process.
+CREATE TABLE IF NOT EXISTS LinkClientPCtoDelinquencyFeeType (
+  FeeTypeID integer,
+  ClientID integer,
+  PostingCodeID integer
+);
+
+CREATE TABLE IF NOT EXISTS LinkClientPCtoDelinquencyProcess (
+  DelinquencyProcessID integer,
+  ClientID integer,
+  PostingCodeID integer
+);
+
+-- Resale statuses a delinquency stage may set (frmDelinquencyStage).
+CREATE TABLE IF NOT EXISTS ResaleStatuses (
+  rsID serial PRIMARY KEY,
+  ResaleStatus varchar(100),
+  DisplayOrder integer DEFAULT 0
+);
+
+-- Phones and e-mail addresses of contacts (019 ImportOps; linked through LinkPhone, LinkEmailAddress).
+CREATE TABLE IF NOT EXISTS Phones (
+  PhoneID serial PRIMARY KEY,
+  Number varchar(50),
+  PhoneTypeID integer,
+  Extension varchar(20),
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+CREATE TABLE IF NOT EXISTS EmailAddresses (
+  EmailID serial PRIMARY KEY,
+  Email varchar(255),
+  IsDeleted boolean NOT NULL DEFAULT false
+);

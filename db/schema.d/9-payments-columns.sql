@@ -1,0 +1,139 @@
+-- Columns that the group 'payments' (db/procedures/payments.sql, the deposit, lockbox, ACH,
+-- delinquency and interest jobs) reads and writes on tables it does not own. Loaded after every
+-- owner's file, so each table is there first; a missing one is created with its key.
+
+ALTER TABLE Clients ADD COLUMN IF NOT EXISTS DivisionID integer;
+
+CREATE TABLE IF NOT EXISTS Accounts (AccountID serial PRIMARY KEY);
+ALTER TABLE Accounts ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE Accounts ADD COLUMN IF NOT EXISTS AccountName varchar(100);
+ALTER TABLE Accounts ADD COLUMN IF NOT EXISTS AccountNumber varchar(50);
+ALTER TABLE Accounts ADD COLUMN IF NOT EXISTS BankAccountNumber varchar(50);
+ALTER TABLE Accounts ADD COLUMN IF NOT EXISTS BankID integer;
+
+CREATE TABLE IF NOT EXISTS Banks (BankID serial PRIMARY KEY);
+ALTER TABLE Banks ADD COLUMN IF NOT EXISTS Name varchar(100);
+ALTER TABLE Banks ADD COLUMN IF NOT EXISTS RoutingNumber varchar(20);
+ALTER TABLE Banks ADD COLUMN IF NOT EXISTS DepositRoutingNumber varchar(20);
+
+CREATE TABLE IF NOT EXISTS DepositSlipSettings (DepositSlipSettingID serial PRIMARY KEY);
+ALTER TABLE DepositSlipSettings ADD COLUMN IF NOT EXISTS Name varchar(100);
+ALTER TABLE DepositSlipSettings ADD COLUMN IF NOT EXISTS IsDefault boolean DEFAULT false;
+ALTER TABLE DepositSlipSettings ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT false;
+
+CREATE TABLE IF NOT EXISTS ARTransactions (ARTransactionID serial PRIMARY KEY);
+ALTER TABLE ARTransactions ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE ARTransactions ADD COLUMN IF NOT EXISTS UnitAccountID integer;
+ALTER TABLE ARTransactions ADD COLUMN IF NOT EXISTS TAcctID integer;
+ALTER TABLE ARTransactions ADD COLUMN IF NOT EXISTS PostingCodeID integer;
+ALTER TABLE ARTransactions ADD COLUMN IF NOT EXISTS CostCenterID integer;
+ALTER TABLE ARTransactions ADD COLUMN IF NOT EXISTS GLTransactionID integer;
+ALTER TABLE ARTransactions ADD COLUMN IF NOT EXISTS PostingDate timestamp;
+ALTER TABLE ARTransactions ADD COLUMN IF NOT EXISTS Amount numeric(19,4) DEFAULT 0;
+ALTER TABLE ARTransactions ADD COLUMN IF NOT EXISTS Description varchar(255);
+ALTER TABLE ARTransactions ADD COLUMN IF NOT EXISTS RefNumber varchar(50);
+ALTER TABLE ARTransactions ADD COLUMN IF NOT EXISTS PaymentType integer DEFAULT 0;
+ALTER TABLE ARTransactions ADD COLUMN IF NOT EXISTS DebitAccountID integer;
+ALTER TABLE ARTransactions ADD COLUMN IF NOT EXISTS CreditAccountID integer;
+ALTER TABLE ARTransactions ADD COLUMN IF NOT EXISTS CCID integer;
+ALTER TABLE ARTransactions ADD COLUMN IF NOT EXISTS Source integer;
+ALTER TABLE ARTransactions ADD COLUMN IF NOT EXISTS ARBasis integer;
+ALTER TABLE ARTransactions ADD COLUMN IF NOT EXISTS Reversed boolean DEFAULT false;
+ALTER TABLE ARTransactions ADD COLUMN IF NOT EXISTS ReversalID integer;
+ALTER TABLE ARTransactions ADD COLUMN IF NOT EXISTS IsInterest boolean DEFAULT false;
+ALTER TABLE ARTransactions ADD COLUMN IF NOT EXISTS DelinquencyID integer;
+ALTER TABLE ARTransactions ADD COLUMN IF NOT EXISTS LockboxRecordID integer;
+ALTER TABLE ARTransactions ADD COLUMN IF NOT EXISTS BatchID integer;
+ALTER TABLE ARTransactions ADD COLUMN IF NOT EXISTS SplitLinkID integer;
+ALTER TABLE ARTransactions ADD COLUMN IF NOT EXISTS DateCreated timestamp DEFAULT LOCALTIMESTAMP;
+ALTER TABLE ARTransactions ADD COLUMN IF NOT EXISTS CreatedBy integer;
+ALTER TABLE ARTransactions ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT false;
+
+CREATE TABLE IF NOT EXISTS TransactionAccounts (TAcctID serial PRIMARY KEY);
+ALTER TABLE TransactionAccounts ADD COLUMN IF NOT EXISTS TAcctName varchar(100);
+ALTER TABLE TransactionAccounts ADD COLUMN IF NOT EXISTS SecDeposit boolean DEFAULT false;
+
+CREATE TABLE IF NOT EXISTS PostingCodes (PostingCodeID serial PRIMARY KEY);
+ALTER TABLE PostingCodes ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE PostingCodes ADD COLUMN IF NOT EXISTS PostingCode varchar(100);
+ALTER TABLE PostingCodes ADD COLUMN IF NOT EXISTS ACHFlag boolean DEFAULT false;
+
+CREATE TABLE IF NOT EXISTS CostCenters (CostCenterID serial PRIMARY KEY);
+ALTER TABLE CostCenters ADD COLUMN IF NOT EXISTS CostCenterName varchar(100);
+
+CREATE TABLE IF NOT EXISTS GeneralLedger (GLID serial PRIMARY KEY);
+ALTER TABLE GeneralLedger ADD COLUMN IF NOT EXISTS AccountID integer;
+ALTER TABLE GeneralLedger ADD COLUMN IF NOT EXISTS GLTransactionID integer;
+ALTER TABLE GeneralLedger ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE GeneralLedger ADD COLUMN IF NOT EXISTS UnitAccountID integer;
+ALTER TABLE GeneralLedger ADD COLUMN IF NOT EXISTS PostingDate timestamp;
+ALTER TABLE GeneralLedger ADD COLUMN IF NOT EXISTS Amount numeric(19,4) DEFAULT 0;
+ALTER TABLE GeneralLedger ADD COLUMN IF NOT EXISTS RefNumber varchar(50);
+ALTER TABLE GeneralLedger ADD COLUMN IF NOT EXISTS Description varchar(255);
+ALTER TABLE GeneralLedger ADD COLUMN IF NOT EXISTS Reversal boolean DEFAULT false;
+ALTER TABLE GeneralLedger ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT false;
+ALTER TABLE PostingCodes ADD COLUMN IF NOT EXISTS Type integer DEFAULT 0;
+ALTER TABLE PostingCodes ADD COLUMN IF NOT EXISTS LockBoxFlag boolean DEFAULT false;
+ALTER TABLE PostingCodes ADD COLUMN IF NOT EXISTS LockboxCode varchar(50);
+ALTER TABLE PostingCodes ADD COLUMN IF NOT EXISTS DebitGLAcctID integer;
+ALTER TABLE PostingCodes ADD COLUMN IF NOT EXISTS CreditGLAcctID integer;
+ALTER TABLE PostingCodes ADD COLUMN IF NOT EXISTS Precedence integer DEFAULT 0;
+ALTER TABLE PostingCodes ADD COLUMN IF NOT EXISTS ApplicationPrecedence integer DEFAULT 0;
+ALTER TABLE PostingCodes ADD COLUMN IF NOT EXISTS PaymentPostingCodeID integer;
+ALTER TABLE PostingCodes ADD COLUMN IF NOT EXISTS AutoApplyFlag boolean DEFAULT false;
+ALTER TABLE PostingCodes ADD COLUMN IF NOT EXISTS CostCenterID integer;
+ALTER TABLE PostingCodes ADD COLUMN IF NOT EXISTS TAcctID integer;
+ALTER TABLE PostingCodes ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT false;
+
+ALTER TABLE TransactionAccounts ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE TransactionAccounts ADD COLUMN IF NOT EXISTS IsDefault boolean DEFAULT false;
+ALTER TABLE TransactionAccounts ADD COLUMN IF NOT EXISTS InterestBearing boolean DEFAULT false;
+ALTER TABLE TransactionAccounts ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT false;
+
+ALTER TABLE Banks ADD COLUMN IF NOT EXISTS MgmtCoID varchar(50);
+ALTER TABLE Banks ADD COLUMN IF NOT EXISTS LockboxType integer DEFAULT 0;
+ALTER TABLE Banks ADD COLUMN IF NOT EXISTS IntegrationPartnerID integer DEFAULT 0;
+ALTER TABLE Banks ADD COLUMN IF NOT EXISTS UseAdvancedIntegration boolean DEFAULT false;
+ALTER TABLE Banks ADD COLUMN IF NOT EXISTS PPOutputType integer DEFAULT 0;
+ALTER TABLE Banks ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT false;
+
+CREATE TABLE IF NOT EXISTS AppliedPayments (ID serial PRIMARY KEY);
+ALTER TABLE AppliedPayments ADD COLUMN IF NOT EXISTS ARTransChargeID integer;
+ALTER TABLE AppliedPayments ADD COLUMN IF NOT EXISTS ARTransPaymentID integer;
+ALTER TABLE AppliedPayments ADD COLUMN IF NOT EXISTS Amount numeric(19,4) DEFAULT 0;
+ALTER TABLE AppliedPayments ADD COLUMN IF NOT EXISTS GLTransactionID integer;
+ALTER TABLE AppliedPayments ADD COLUMN IF NOT EXISTS PostingDate timestamp;
+ALTER TABLE AppliedPayments ADD COLUMN IF NOT EXISTS ApplicationType integer;
+ALTER TABLE AppliedPayments ADD COLUMN IF NOT EXISTS CreatedBy integer;
+ALTER TABLE AppliedPayments ADD COLUMN IF NOT EXISTS DateCreated timestamp DEFAULT LOCALTIMESTAMP;
+ALTER TABLE AppliedPayments ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT false;
+
+ALTER TABLE UnitAccounts ADD COLUMN IF NOT EXISTS IsCurrent boolean DEFAULT true;
+ALTER TABLE Units ADD COLUMN IF NOT EXISTS City varchar(50);
+ALTER TABLE Units ADD COLUMN IF NOT EXISTS State varchar(20);
+ALTER TABLE Units ADD COLUMN IF NOT EXISTS ZipCode varchar(20);
+ALTER TABLE Units ADD COLUMN IF NOT EXISTS Address2 varchar(100);
+
+CREATE TABLE IF NOT EXISTS Groups (GroupID serial PRIMARY KEY);
+ALTER TABLE Groups ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE Groups ADD COLUMN IF NOT EXISTS GroupName varchar(100);
+
+CREATE TABLE IF NOT EXISTS DefaultImportDefinitions (ImportDefinitionID serial PRIMARY KEY);
+ALTER TABLE DefaultImportDefinitions ADD COLUMN IF NOT EXISTS ImportTypeID integer;
+ALTER TABLE DefaultImportDefinitions ADD COLUMN IF NOT EXISTS DefinitionName varchar(255);
+ALTER TABLE DefaultImportDefinitions ADD COLUMN IF NOT EXISTS DefinitionBlob bytea;
+ALTER TABLE DefaultImportDefinitions ADD COLUMN IF NOT EXISTS CreatedBy integer;
+ALTER TABLE Clients ADD COLUMN IF NOT EXISTS AccountNumberSetting integer DEFAULT 0;
+ALTER TABLE Clients ADD COLUMN IF NOT EXISTS ExtendAddressToUnits boolean DEFAULT false;
+ALTER TABLE Units ADD COLUMN IF NOT EXISTS UnitNumber varchar(20);
+
+CREATE TABLE IF NOT EXISTS BillingRecords (BillingRecordID serial PRIMARY KEY);
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS UnitAccountID integer;
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS PostingCodeID integer;
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS TAcctID integer;
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS Amount numeric(19,4) DEFAULT 0;
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS Frequency integer DEFAULT 0;
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS StartDate timestamp;
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS EndDate timestamp;
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS CalcType integer DEFAULT 0;
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT false;
