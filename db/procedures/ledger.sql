@@ -3,3 +3,121 @@
 -- SELECT * FROM name(a, b), binding parameters by position; output parameters are read from the
 -- columns of the same name. Each is written from what its callers send and read. Loaded by
 -- db/setup.sh after db/schema.sql.
+
+-- The first day of the fiscal year that holds the given day, for a client whose year starts in FYStartMonth.
+CREATE OR REPLACE FUNCTION ledger_fystart(ClientID integer, Day timestamp) RETURNS timestamp
+LANGUAGE sql STABLE AS $$
+  SELECT make_timestamp(extract(year FROM $2)::int - CASE WHEN extract(month FROM $2) < c.FYStartMonth THEN 1 ELSE 0 END,
+                        greatest(c.FYStartMonth, 1), 1, 0, 0, 0)
+  FROM Clients c WHERE c.ClientID = $1
+$$;
+
+-- frmChartofAccounts / frmMasterChartOfAccounts: the client's accounts with their type, category and
+-- balances (all time, and this fiscal year), each positive on the account type's normal side.
+CREATE OR REPLACE FUNCTION LoadChartOfAccountsWithFY(ClientID integer)
+RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer,
+  AccountType varchar, DebitPositive boolean, AcctCategoryID integer, CategoryName varchar, DisplayOrder integer,
+  ParentID integer, Description text, IsBankLink boolean, BankID integer, BankAccountNumber varchar,
+  CheckNumberSeries integer, StartingCheckNumber integer, ACHAccount boolean, ACHCompanyIDString varchar,
+  ShowBankAddress boolean, ShowLocation boolean, ShowFractional boolean, ShowAccountName boolean, UseName boolean,
+  UseOther boolean, OtherName varchar, Reserve boolean, TransferToReserve boolean, OverrideDigitalSignature boolean,
+  ThresholdAmount numeric, BankAccountRequestID integer, Inactive boolean, Balance numeric, FYBalance numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.ClientID, a.AccountNumber, a.AccountName, a.AccountTypeID, t.AccountType, coalesce(t.DebitPositive, true),
+    a.AcctCategoryID, c.CategoryName, a.DisplayOrder, a.ParentID, a.Description, a.IsBankLink, a.BankID, a.BankAccountNumber,
+    a.CheckNumberSeries, a.StartingCheckNumber, a.ACHAccount, a.ACHCompanyIDString, a.ShowBankAddress, a.ShowLocation,
+    a.ShowFractional, a.ShowAccountName, a.UseName, a.UseOther, a.OtherName, a.Reserve, a.TransferToReserve,
+    a.OverrideDigitalSignature, a.ThresholdAmount, a.BankAccountRequestID, a.Inactive,
+    coalesce(sum(CASE WHEN g.Debit = coalesce(t.DebitPositive, true) THEN g.Amount ELSE -g.Amount END), 0),
+    coalesce(sum(CASE WHEN g.PostingDate < ledger_fystart(a.ClientID, LOCALTIMESTAMP) THEN 0
+                      WHEN g.Debit = coalesce(t.DebitPositive, true) THEN g.Amount ELSE -g.Amount END), 0)
+  FROM Accounts a
+  LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+  LEFT JOIN AccountCategories c ON c.AcctCategoryID = a.AcctCategoryID
+  LEFT JOIN GeneralLedger g ON g.AccountID = a.AccountID AND NOT g.IsDeleted
+  WHERE a.ClientID = $1 AND NOT a.IsDeleted
+  GROUP BY a.AccountID, t.AccountType, t.DebitPositive, c.CategoryName
+  ORDER BY a.AccountNumber
+$$;
+
+-- frmChartofAccounts: the chart's accounts (AccountID, AccountNumber, AccountName) for a selection list.
+CREATE OR REPLACE FUNCTION LoadChartOfAccounts(ClientID integer)
+RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer,
+  AccountType varchar, AcctCategoryID integer, CategoryName varchar, DisplayOrder integer, ParentID integer,
+  Description text, IsBankLink boolean, BankID integer, Inactive boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.ClientID, a.AccountNumber, a.AccountName, a.AccountTypeID, t.AccountType, a.AcctCategoryID, c.CategoryName,
+    a.DisplayOrder, a.ParentID, a.Description, a.IsBankLink, a.BankID, a.Inactive
+  FROM Accounts a LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+  LEFT JOIN AccountCategories c ON c.AcctCategoryID = a.AcctCategoryID
+  WHERE a.ClientID = $1 AND NOT a.IsDeleted ORDER BY a.AccountNumber
+$$;
+
+-- The GL viewer's rows of one account (from a start date): each GL line with its account, cost
+-- center and the account type's side, and the debits and credits brought forward before the start.
+CREATE OR REPLACE FUNCTION LoadGLTransactionsForAccountByStartDate(AccountID integer, StartDate timestamp)
+RETURNS TABLE (GLID integer, TransactionID integer, ClientID integer, AccountID integer, AccountNumber varchar, AccountName varchar,
+  PostingDate timestamp, Source integer, Debit boolean, Amount numeric, Description varchar, LongDescription text,
+  CostCenterID integer, CostCenterName varchar, Reconciled boolean, DebitPositive boolean,
+  DebitBalForward numeric, CreditBalForward numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT g.GLID, g.TransactionID, g.ClientID, g.AccountID, a.AccountNumber, a.AccountName, g.PostingDate, g.Source, g.Debit,
+    g.Amount, g.Description, g.LongDescription, g.CostCenterID, cc.CostCenterName, g.Reconciled, coalesce(t.DebitPositive, true),
+    (SELECT coalesce(sum(b.Amount), 0) FROM GeneralLedger b WHERE b.AccountID = $1 AND b.Debit AND NOT b.IsDeleted AND b.PostingDate < $2),
+    (SELECT coalesce(sum(b.Amount), 0) FROM GeneralLedger b WHERE b.AccountID = $1 AND NOT b.Debit AND NOT b.IsDeleted AND b.PostingDate < $2)
+  FROM GeneralLedger g JOIN Accounts a ON a.AccountID = g.AccountID
+  LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+  LEFT JOIN CostCenters cc ON cc.CostCenterID = g.CostCenterID AND g.CostCenterID > 0
+  WHERE g.AccountID = $1 AND NOT g.IsDeleted AND g.PostingDate >= $2
+  ORDER BY g.PostingDate, g.GLID
+$$;
+
+-- The GL viewer without settings: every row of the account.
+CREATE OR REPLACE FUNCTION LoadGLTransactionsForGLID(AccountID integer)
+RETURNS TABLE (GLID integer, TransactionID integer, ClientID integer, AccountID integer, AccountNumber varchar, AccountName varchar,
+  PostingDate timestamp, Source integer, Debit boolean, Amount numeric, Description varchar, LongDescription text,
+  CostCenterID integer, CostCenterName varchar, Reconciled boolean, DebitPositive boolean,
+  DebitBalForward numeric, CreditBalForward numeric)
+LANGUAGE sql STABLE AS $$ SELECT * FROM LoadGLTransactionsForAccountByStartDate($1, '1899-01-01') $$;
+
+-- The GL viewer's detail pane: every line of one GL transaction.
+CREATE OR REPLACE FUNCTION LoadGLTransactionDetails(TransactionID integer)
+RETURNS TABLE (GLID integer, TransactionID integer, AccountID integer, AccountNumber varchar, AccountName varchar,
+  CostCenterName varchar, Description varchar, LongDescription text, Debit boolean, Amount numeric, PostingDate timestamp, Source integer)
+LANGUAGE sql STABLE AS $$
+  SELECT g.GLID, g.TransactionID, g.AccountID, a.AccountNumber, a.AccountName, cc.CostCenterName, g.Description, g.LongDescription,
+    g.Debit, g.Amount, g.PostingDate, g.Source
+  FROM GeneralLedger g LEFT JOIN Accounts a ON a.AccountID = g.AccountID
+  LEFT JOIN CostCenters cc ON cc.CostCenterID = g.CostCenterID AND g.CostCenterID > 0
+  WHERE g.TransactionID = $1 AND NOT g.IsDeleted ORDER BY g.Debit DESC, g.GLID
+$$;
+
+-- frmAccountCategories: the client's account categories.
+CREATE OR REPLACE FUNCTION LoadAccountCategories(ClientID integer)
+RETURNS SETOF AccountCategories LANGUAGE sql STABLE AS $$
+  SELECT * FROM AccountCategories c WHERE c.ClientID = $1 AND NOT c.IsDeleted ORDER BY c.DisplayOrder, c.CategoryName
+$$;
+
+-- AccountCategory.Save: insert (AcctCategoryID 0) or update; IsDeleted flags it; the id comes back in NewID.
+CREATE OR REPLACE FUNCTION SaveAccountCategory(AcctCategoryID integer, CategoryName varchar, ClientID integer, DisplayOrder integer,
+  IsDeleted boolean, UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF $1 > 0 THEN
+    UPDATE AccountCategories c SET CategoryName = $2, ClientID = $3, DisplayOrder = $4, IsDeleted = $5, LastModified = LOCALTIMESTAMP, ModifiedBy = $6
+    WHERE c.AcctCategoryID = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO AccountCategories (CategoryName, ClientID, DisplayOrder, IsDeleted, CreatedBy) VALUES ($2, $3, $4, $5, $6)
+    RETURNING AccountCategories.AcctCategoryID INTO NewID;
+  END IF;
+END $$;
+
+-- Chart of accounts import: how many of the client's accounts have GL rows (COACount), are named on
+-- invoice lines (InvCount), and how many of its posting codes are used on AR transactions (PCCount).
+CREATE OR REPLACE FUNCTION GetUsedCOAValues(ClientID integer, OUT COACount integer, OUT InvCount integer, OUT PCCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT (SELECT count(DISTINCT g.AccountID)::int FROM GeneralLedger g WHERE g.ClientID = $1 AND NOT g.IsDeleted),
+         (SELECT count(DISTINCT l.ExpenseGLAccountID)::int FROM InvoiceLineItems l JOIN Accounts a ON a.AccountID = l.ExpenseGLAccountID WHERE a.ClientID = $1),
+         (SELECT count(DISTINCT t.PostingCodeID)::int FROM ARTransactions t WHERE t.ClientID = $1 AND NOT t.IsDeleted)
+$$;
