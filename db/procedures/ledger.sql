@@ -121,3 +121,103 @@ LANGUAGE sql STABLE AS $$
          (SELECT count(DISTINCT l.ExpenseGLAccountID)::int FROM InvoiceLineItems l JOIN Accounts a ON a.AccountID = l.ExpenseGLAccountID WHERE a.ClientID = $1),
          (SELECT count(DISTINCT t.PostingCodeID)::int FROM ARTransactions t WHERE t.ClientID = $1 AND NOT t.IsDeleted)
 $$;
+
+-- Journal entries: the client's accounts for the line pickers (number, name, bank link, inactive).
+CREATE OR REPLACE FUNCTION LoadChartOfAccountsShortJE(ClientID integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, IsBankLink boolean, Inactive boolean, BankID integer, AccountTypeID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.AccountNumber, a.AccountName, a.IsBankLink, a.Inactive, a.BankID, a.AccountTypeID
+  FROM Accounts a WHERE a.ClientID = $1 AND NOT a.IsDeleted ORDER BY a.AccountNumber
+$$;
+
+-- Journal entries (read only): the one client of the entry, with the AP columns the client pickers read.
+CREATE OR REPLACE FUNCTION LoadAllAssignedClient(ClientID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, ClientCode varchar, APBasis integer, APAccountID integer, Inactive boolean, IsRentalClient integer)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName, c.ClientCode, c.APBasis, c.APGLAccountID, c.InActive, c.MainModule
+  FROM Clients c WHERE c.ClientID = $1
+$$;
+
+-- Memorized journal entries: the categories.
+CREATE OR REPLACE FUNCTION LoadRecurringGLCategories() RETURNS SETOF RecurringGLCategories
+LANGUAGE sql STABLE AS $$ SELECT * FROM RecurringGLCategories ORDER BY Category $$;
+
+-- frmJournalEntryDX: saves a memorized entry's setting (SettingID 0 inserts) and hands back its id.
+CREATE OR REPLACE FUNCTION SaveRecurringGLSetting(SettingID integer, ClientID integer, DisplayName varchar, StartDate timestamp,
+  EndDate timestamp, Frequency integer, PostingDay integer, RecGLCategoryID integer, EndType integer, LastUsed timestamp, UserID integer)
+RETURNS integer LANGUAGE plpgsql AS $$
+DECLARE id integer;
+BEGIN
+  IF $1 > 0 THEN
+    UPDATE RecurringGLSettings s SET ClientID = $2, DisplayName = $3, StartDate = $4, EndDate = $5, Frequency = $6, PostingDay = $7,
+      RecGLCategoryID = $8, EndType = $9, LastUsed = coalesce($10, s.LastUsed), LastModified = LOCALTIMESTAMP, ModifiedBy = $11
+    WHERE s.SettingID = $1;
+    RETURN $1;
+  ELSE
+    INSERT INTO RecurringGLSettings (ClientID, DisplayName, StartDate, EndDate, Frequency, PostingDay, RecGLCategoryID, EndType, LastUsed, CreatedBy)
+      VALUES ($2, $3, $4, $5, $6, $7, $8, $9, $10, $11) RETURNING RecurringGLSettings.SettingID INTO id;
+    RETURN id;
+  END IF;
+END $$;
+
+-- frmJournalEntryDX: saves one line of a memorized entry (EntryID 0 inserts) and hands back its id.
+CREATE OR REPLACE FUNCTION SaveRecurringGLEntry(EntryID integer, SettingID integer, Debit boolean, Amount numeric, ClientID integer,
+  Description varchar, AccountID integer, CostCenterID integer, UserID integer)
+RETURNS integer LANGUAGE plpgsql AS $$
+DECLARE id integer;
+BEGIN
+  IF $1 > 0 THEN
+    UPDATE RecurringGLEntries e SET SettingID = $2, Debit = $3, Amount = $4, ClientID = $5, Description = $6, AccountID = $7,
+      CostCenterID = $8, IsDeleted = false, LastModified = LOCALTIMESTAMP, ModifiedBy = $9
+    WHERE e.EntryID = $1;
+    RETURN $1;
+  ELSE
+    INSERT INTO RecurringGLEntries (SettingID, Debit, Amount, ClientID, Description, AccountID, CostCenterID, CreatedBy)
+      VALUES ($2, $3, $4, $5, $6, $7, $8, $9) RETURNING RecurringGLEntries.EntryID INTO id;
+    RETURN id;
+  END IF;
+END $$;
+
+-- frmRecurringGLEntries: the memorized entries that the given filter (T-SQL conditions on s, the
+-- setting, each beginning with AND) keeps, with the client, category and the total of the debits.
+CREATE OR REPLACE FUNCTION LoadAllRecurringJournalEntries(Filter text)
+RETURNS TABLE (SettingID integer, ClientID integer, ClientName varchar, DisplayName varchar, Category varchar, DebitAmount numeric,
+  LastUsed timestamp, StartDate timestamp, EndDate timestamp, Frequency integer, PostingDay integer, EndType integer, RecGLCategoryID integer)
+LANGUAGE plpgsql STABLE AS $$
+BEGIN
+  RETURN QUERY EXECUTE
+    'SELECT s.SettingID, s.ClientID, c.ClientName, s.DisplayName, k.Category,
+       (SELECT coalesce(sum(e.Amount), 0) FROM RecurringGLEntries e WHERE e.SettingID = s.SettingID AND e.Debit AND NOT e.IsDeleted),
+       s.LastUsed, s.StartDate, s.EndDate, s.Frequency, s.PostingDay, s.EndType, s.RecGLCategoryID
+     FROM RecurringGLSettings s JOIN Clients c ON c.ClientID = s.ClientID
+     LEFT JOIN RecurringGLCategories k ON k.CategoryID = s.RecGLCategoryID
+     WHERE NOT s.IsDeleted ' || replace(replace(replace(coalesce($1, ''), 'ISNULL(', 'coalesce('), 'dbo.', ''), '''1/1/2000''', '''2000-01-01''::timestamp') ||
+    ' ORDER BY c.ClientName, s.DisplayName';
+END $$;
+
+-- Whether today is a posting day of a schedule: started, not past its end (EndType 0: never ends),
+-- and not yet posted in the current period of the frequency (0 monthly, 1 quarterly, 2 semi-annually,
+-- 3 annually).
+CREATE OR REPLACE FUNCTION IsTodayInScheduleWindow(Frequency integer, StartDate timestamp, EndType integer, EndDate timestamp, LastUsed timestamp)
+RETURNS integer LANGUAGE sql STABLE AS $$
+  SELECT CASE WHEN coalesce($2, '-infinity') > LOCALTIMESTAMP THEN 0
+              WHEN coalesce($3, 0) <> 0 AND $4 IS NOT NULL AND $4 < date_trunc('day', LOCALTIMESTAMP) THEN 0
+              WHEN $5 IS NULL THEN 1
+              WHEN $5 + make_interval(months => CASE coalesce($1, 0) WHEN 1 THEN 3 WHEN 2 THEN 6 WHEN 3 THEN 12 ELSE 1 END) <= LOCALTIMESTAMP THEN 1
+              ELSE 0 END
+$$;
+
+-- frmRecurringGl: every memorized entry's schedule with its client.
+CREATE OR REPLACE FUNCTION LoadRecurringSettings()
+RETURNS TABLE (SettingID integer, ClientID integer, ClientName varchar, DisplayName varchar, StartDate timestamp, EndDate timestamp,
+  Frequency integer, PostingDay integer, RecGLCategoryID integer, EndType integer, LastUsed timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT s.SettingID, s.ClientID, c.ClientName, s.DisplayName, s.StartDate, s.EndDate, s.Frequency, s.PostingDay, s.RecGLCategoryID, s.EndType, s.LastUsed
+  FROM RecurringGLSettings s JOIN Clients c ON c.ClientID = s.ClientID WHERE NOT s.IsDeleted ORDER BY c.ClientName, s.DisplayName
+$$;
+
+-- frmRecurringGl: flags a memorized entry and its lines deleted.
+CREATE OR REPLACE FUNCTION DeleteRecurringEntry(SettingID integer) RETURNS void LANGUAGE sql AS $$
+  UPDATE RecurringGLSettings s SET IsDeleted = true, LastModified = LOCALTIMESTAMP WHERE s.SettingID = $1;
+  UPDATE RecurringGLEntries e SET IsDeleted = true, LastModified = LOCALTIMESTAMP WHERE e.SettingID = $1;
+$$;

@@ -7,3 +7,36 @@ CREATE TABLE IF NOT EXISTS AccountCategories (
   CreatedBy integer, LastModified timestamp, ModifiedBy integer,
   IsDeleted boolean NOT NULL DEFAULT false
 );
+
+-- Memorized (recurring) journal entries: a setting (schedule) per entry, its lines, and categories.
+CREATE TABLE IF NOT EXISTS RecurringGLCategories (
+  CategoryID serial PRIMARY KEY,
+  Category varchar(100) NOT NULL
+);
+
+CREATE TABLE IF NOT EXISTS RecurringGLSettings (
+  SettingID serial PRIMARY KEY,
+  ClientID integer NOT NULL,
+  DisplayName varchar(255),
+  StartDate timestamp, EndDate timestamp,
+  Frequency integer NOT NULL DEFAULT 0,
+  PostingDay integer NOT NULL DEFAULT 1,
+  RecGLCategoryID integer,
+  EndType integer NOT NULL DEFAULT 0,
+  LastUsed timestamp,
+  CreatedBy integer, LastModified timestamp, ModifiedBy integer,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+CREATE TABLE IF NOT EXISTS RecurringGLEntries (
+  EntryID serial PRIMARY KEY,
+  SettingID integer NOT NULL,
+  Debit boolean NOT NULL DEFAULT true,
+  Amount numeric(19,4) NOT NULL DEFAULT 0,
+  ClientID integer NOT NULL,
+  Description varchar(255),
+  AccountID integer NOT NULL DEFAULT 0,
+  CostCenterID integer NOT NULL DEFAULT 0,
+  CreatedBy integer, LastModified timestamp, ModifiedBy integer,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
