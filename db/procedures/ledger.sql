@@ -221,3 +221,27 @@ CREATE OR REPLACE FUNCTION DeleteRecurringEntry(SettingID integer) RETURNS void 
   UPDATE RecurringGLSettings s SET IsDeleted = true, LastModified = LOCALTIMESTAMP WHERE s.SettingID = $1;
   UPDATE RecurringGLEntries e SET IsDeleted = true, LastModified = LOCALTIMESTAMP WHERE e.SettingID = $1;
 $$;
+
+-- frmCostCenters: how many GL lines use a cost center (a used one can't be deleted).
+CREATE OR REPLACE FUNCTION GetCCUsageCount(CostCenterID integer) RETURNS integer
+LANGUAGE sql STABLE AS $$
+  SELECT count(*)::int FROM GeneralLedger g WHERE g.CostCenterID = $1 AND NOT g.IsDeleted
+$$;
+
+-- frmCostCenters: flags a cost center deleted.
+CREATE OR REPLACE FUNCTION DeleteCostCenter(CostCenterID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE CostCenters c SET IsDeleted = true, LastModified = LOCALTIMESTAMP, ModifiedBy = $2 WHERE c.CostCenterID = $1
+$$;
+
+-- Posting codes: how many AR transactions were posted with a posting code.
+CREATE OR REPLACE FUNCTION GetPostingCodeUsageCount(PostingCodeID integer) RETURNS integer
+LANGUAGE sql STABLE AS $$
+  SELECT count(*)::int FROM ARTransactions t WHERE t.PostingCodeID = $1 AND NOT t.IsDeleted
+$$;
+
+-- Posting codes: flags a posting code deleted.
+CREATE OR REPLACE FUNCTION DeletePostingCode(PostingCodeID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE PostingCodes p SET IsDeleted = true, LastModified = LOCALTIMESTAMP, ModifiedBy = $2 WHERE p.PostingCodeID = $1
+$$;
