@@ -245,3 +245,83 @@ CREATE OR REPLACE FUNCTION DeletePostingCode(PostingCodeID integer, UserID integ
 LANGUAGE sql AS $$
   UPDATE PostingCodes p SET IsDeleted = true, LastModified = LOCALTIMESTAMP, ModifiedBy = $2 WHERE p.PostingCodeID = $1
 $$;
+
+-- Bank reconciliation: the bank account's GL lines not reconciled yet (Debit: deposits, else checks).
+CREATE OR REPLACE FUNCTION LoadUnReconciledTransactions(AccountID integer)
+RETURNS TABLE (GLID integer, TransactionID integer, PostingDate timestamp, GLPostingDate timestamp, CheckNumber varchar, PayeeID integer,
+  Debit boolean, Amount numeric, DepositID integer, Description varchar, LineItemDescription varchar, PostingCode varchar, Voided boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT g.GLID, g.TransactionID, g.PostingDate, g.PostingDate, NULL::varchar, 0, g.Debit, g.Amount, 0, g.Description,
+    g.LongDescription::varchar, NULL::varchar, false
+  FROM GeneralLedger g WHERE g.AccountID = $1 AND NOT g.Reconciled AND NOT g.IsDeleted ORDER BY g.PostingDate, g.GLID
+$$;
+
+-- Bank reconciliation: the balance of the account's reconciled GL lines (deposits less checks).
+CREATE OR REPLACE FUNCTION GetReconciledBalance(AccountID integer, OUT ReconciledBalance numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END), 0)
+  FROM GeneralLedger g WHERE g.AccountID = $1 AND g.Reconciled AND NOT g.IsDeleted
+$$;
+
+-- Bank reconciliation: the book balance of the account at the statement date.
+CREATE OR REPLACE FUNCTION GetCurrentStatementBalance(AccountID integer, StatementDate timestamp, OUT CurrentBalance numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END), 0)
+  FROM GeneralLedger g WHERE g.AccountID = $1 AND g.PostingDate <= $2 AND NOT g.IsDeleted
+$$;
+
+-- Bank reconciliation: the account's latest reconciliation.
+CREATE OR REPLACE FUNCTION GetLastAccountReconciliation(AccountID integer)
+RETURNS TABLE (ReconciliationID integer, ReconciliationDate timestamp, InterestGLAccountID integer, BankFeeGLAccountID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT r.ReconciliationID, r.ReconciliationDate, r.InterestGLAccountID, r.BankFeeGLAccountID
+  FROM Reconciliations r WHERE r.AccountID = $1 AND NOT r.IsDeleted ORDER BY r.ReconciliationDate DESC, r.ReconciliationID DESC LIMIT 1
+$$;
+
+-- Bank reconciliation: saves a reconciliation; the form then marks its GL lines with the new id.
+CREATE OR REPLACE FUNCTION SaveReconcilation(BankID integer, AccountID integer, ClientID integer, ReconciliationDate timestamp,
+  InterestGLAccountID integer, BankFeeGLAccountID integer, UserID integer, OUT ReconciledID integer)
+LANGUAGE sql AS $$
+  INSERT INTO Reconciliations (BankID, AccountID, ClientID, ReconciliationDate, InterestGLAccountID, BankFeeGLAccountID, CreatedBy)
+  VALUES ($1, $2, $3, $4, $5, $6, $7) RETURNING ReconciliationID
+$$;
+
+-- Bank reconciliation: the GL lines a reconciliation cleared, grouped by transaction.
+CREATE OR REPLACE FUNCTION LoadReconciliationTransactions(ReconciliationID integer)
+RETURNS TABLE (GLID integer, TransactionID integer, ClientID integer, AccountID integer, PostingDate timestamp, Source integer, Debit boolean,
+  Amount numeric, CostCenterID integer, Description varchar, LongDescription text, Reconciled boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT g.GLID, g.TransactionID, g.ClientID, g.AccountID, g.PostingDate, g.Source, g.Debit, g.Amount, g.CostCenterID, g.Description,
+    g.LongDescription, g.Reconciled
+  FROM GeneralLedger g WHERE g.ReconciledID = $1 AND NOT g.IsDeleted ORDER BY g.TransactionID, g.GLID
+$$;
+
+-- Bank reconciliation: undoes the last reconciliation (its GL lines are open again, and it is flagged deleted).
+CREATE OR REPLACE FUNCTION RollbackReconciliation(ReconciliationID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE GeneralLedger g SET Reconciled = false, ReconciledID = 0, LastModified = LOCALTIMESTAMP, ModifiedBy = $2 WHERE g.ReconciledID = $1;
+  UPDATE AutoRecItems a SET Reconciled = false, GLID = 0 WHERE a.GLID > 0 AND NOT EXISTS (SELECT 1 FROM GeneralLedger g WHERE g.GLID = a.GLID AND g.Reconciled);
+  UPDATE Reconciliations r SET IsDeleted = true, LastModified = LOCALTIMESTAMP, ModifiedBy = $2 WHERE r.ReconciliationID = $1;
+$$;
+
+-- Bank reconciliation: the bank's cleared items for the account that are not reconciled yet.
+CREATE OR REPLACE FUNCTION LoadAutoRecItems(AccountID integer)
+RETURNS TABLE (AutoRecItemID integer, AccountID integer, ItemType integer, RefID integer, RefType integer, RefNumber varchar, CheckNumber varchar,
+  CheckAmount numeric, Description varchar, ClearedDate timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AutoRecItemID, a.AccountID, a.ItemType, a.RefID, a.RefType, a.RefNumber, a.CheckNumber, a.CheckAmount, a.Description, a.ClearedDate
+  FROM AutoRecItems a WHERE a.AccountID = $1 AND NOT a.Reconciled AND NOT a.IsDeleted ORDER BY a.ClearedDate, a.AutoRecItemID
+$$;
+
+-- frmReconciliationPopup: drops a cleared item.
+CREATE OR REPLACE FUNCTION DeleteAutoRecItem(AutoRecItemID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$ UPDATE AutoRecItems a SET IsDeleted = true, LastModified = LOCALTIMESTAMP, ModifiedBy = $2 WHERE a.AutoRecItemID = $1 $$;
+
+-- Bank reconciliation: the interest and bank fees among the bank's cleared items for the account in the
+-- statement's period.
+CREATE OR REPLACE FUNCTION GetAutoRecInterestAndFeesForAccountID(AccountID integer, StartDate timestamp, EndDate timestamp,
+  OUT TotalInterest numeric, OUT TotalFees numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(sum(a.CheckAmount) FILTER (WHERE a.IsInterest), 0), coalesce(sum(a.CheckAmount) FILTER (WHERE a.IsFee), 0)
+  FROM AutoRecItems a WHERE a.AccountID = $1 AND a.ClearedDate >= $2 AND a.ClearedDate < $3 + interval '1 day' AND NOT a.IsDeleted
+$$;

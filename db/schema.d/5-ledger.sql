@@ -40,3 +40,37 @@ CREATE TABLE IF NOT EXISTS RecurringGLEntries (
   CreatedBy integer, LastModified timestamp, ModifiedBy integer,
   IsDeleted boolean NOT NULL DEFAULT false
 );
+
+-- Bank reconciliations of a bank account (its GL lines carry ReconciledID), and the bank's cleared
+-- items that auto reconciliation matches to GL lines.
+CREATE TABLE IF NOT EXISTS Reconciliations (
+  ReconciliationID serial PRIMARY KEY,
+  BankID integer NOT NULL DEFAULT 0,
+  AccountID integer NOT NULL,
+  ClientID integer NOT NULL,
+  ReconciliationDate timestamp NOT NULL,
+  InterestGLAccountID integer NOT NULL DEFAULT 0,
+  BankFeeGLAccountID integer NOT NULL DEFAULT 0,
+  CreatedBy integer, DateCreated timestamp DEFAULT LOCALTIMESTAMP, LastModified timestamp, ModifiedBy integer,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+CREATE TABLE IF NOT EXISTS AutoRecItems (
+  AutoRecItemID serial PRIMARY KEY,
+  AccountID integer NOT NULL,
+  ItemType integer NOT NULL DEFAULT 0,
+  RefID integer NOT NULL DEFAULT 0,
+  RefType integer NOT NULL DEFAULT 0,
+  RefNumber varchar(100),
+  CheckNumber varchar(50),
+  CheckAmount numeric(19,4) NOT NULL DEFAULT 0,
+  Description varchar(255),
+  TranCode varchar(20),
+  IsInterest boolean NOT NULL DEFAULT false,
+  IsFee boolean NOT NULL DEFAULT false,
+  ClearedDate timestamp,
+  Reconciled boolean NOT NULL DEFAULT false,
+  GLID integer NOT NULL DEFAULT 0,
+  CreatedBy integer, LastModified timestamp, ModifiedBy integer,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
