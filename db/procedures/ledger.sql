@@ -325,3 +325,55 @@ LANGUAGE sql STABLE AS $$
   SELECT coalesce(sum(a.CheckAmount) FILTER (WHERE a.IsInterest), 0), coalesce(sum(a.CheckAmount) FILTER (WHERE a.IsFee), 0)
   FROM AutoRecItems a WHERE a.AccountID = $1 AND a.ClearedDate >= $2 AND a.ClearedDate < $3 + interval '1 day' AND NOT a.IsDeleted
 $$;
+
+-- frmSelectBudget: the budgets of the clients the employee is assigned to (all clients when the
+-- employee has no division assignment), newest year first.
+CREATE OR REPLACE FUNCTION LoadAllBudgets(UserID integer)
+RETURNS TABLE (BudgetID integer, ClientID integer, ClientName varchar, Year integer, Name varchar, Note text, Locked boolean, Approved boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT b.BudgetID, b.ClientID, c.ClientName, b.Year, b.Name, b.Note, b.Locked, b.Approved
+  FROM Budgets b JOIN Clients c ON c.ClientID = b.ClientID
+  WHERE NOT b.IsDeleted AND (NOT EXISTS (SELECT 1 FROM DivisionEmployeeAssignments d WHERE d.EmployeeID = $1)
+    OR c.DivisionID = 0 OR c.DivisionID IN (SELECT d.DivisionID FROM DivisionEmployeeAssignments d WHERE d.EmployeeID = $1))
+  ORDER BY c.ClientName, b.Year DESC
+$$;
+
+-- frmBudgeting: one budget.
+CREATE OR REPLACE FUNCTION LoadBudget(BudgetID integer)
+RETURNS TABLE (BudgetID integer, ClientID integer, Year integer, Name varchar, Note text, Locked boolean, Approved boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT b.BudgetID, b.ClientID, b.Year, b.Name, b.Note, b.Locked, b.Approved FROM Budgets b WHERE b.BudgetID = $1
+$$;
+
+-- frmBudgeting: flags a budget deleted.
+CREATE OR REPLACE FUNCTION DeleteBudget(BudgetID integer) RETURNS void
+LANGUAGE sql AS $$ UPDATE Budgets b SET IsDeleted = true WHERE b.BudgetID = $1 $$;
+
+-- frmBudgeting: the client's accounts as budget rows: "number - name", category, and whether each is
+-- an income or an expense account.
+CREATE OR REPLACE FUNCTION LoadChartOfAccountsShortBudgets(ClientID integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, DisplayName varchar, CategoryID integer, CategoryName varchar,
+  AccountType varchar, IsIncomeAccount boolean, IsExpenseAccount boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.AccountNumber, a.AccountName,
+    (a.AccountNumber || CASE WHEN coalesce(a.AccountNumber, '') = '' OR coalesce(a.AccountName, '') = '' THEN '' ELSE ' - ' END || coalesce(a.AccountName, ''))::varchar,
+    a.AcctCategoryID, c.CategoryName, t.AccountType,
+    coalesce(lower(t.AccountType) LIKE '%income%', false), coalesce(lower(t.AccountType) LIKE '%expense%', false)
+  FROM Accounts a LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+  LEFT JOIN AccountCategories c ON c.AcctCategoryID = a.AcctCategoryID
+  WHERE a.ClientID = $1 AND NOT a.IsDeleted AND NOT a.Inactive ORDER BY a.AccountNumber
+$$;
+
+-- frmBudgetFromActuals: the client's actual activity in a period for each account and cost center,
+-- as BudgetAmount (credits less debits; the form turns debit-positive accounts' amounts around) with
+-- the account type's side.
+CREATE OR REPLACE FUNCTION CalculateBudgetAmount(ClientID integer, StartDate timestamp, EndDate timestamp)
+RETURNS TABLE (AccountID integer, CostCenterID integer, AccountType varchar, DebitPositive boolean, BudgetAmount numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, g.CostCenterID, t.AccountType, coalesce(t.DebitPositive, true),
+    sum(CASE WHEN g.Debit THEN -g.Amount ELSE g.Amount END)
+  FROM GeneralLedger g JOIN Accounts a ON a.AccountID = g.AccountID LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+  WHERE g.ClientID = $1 AND g.PostingDate >= $2 AND g.PostingDate <= $3 AND NOT g.IsDeleted
+  GROUP BY a.AccountID, g.CostCenterID, t.AccountType, t.DebitPositive
+  ORDER BY a.AccountID, g.CostCenterID
+$$;
