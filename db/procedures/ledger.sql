@@ -377,3 +377,77 @@ LANGUAGE sql STABLE AS $$
   GROUP BY a.AccountID, g.CostCenterID, t.AccountType, t.DebitPositive
   ORDER BY a.AccountID, g.CostCenterID
 $$;
+
+-- Batch viewer: the kinds of batches.
+CREATE OR REPLACE FUNCTION LoadBatchTypes() RETURNS SETOF BatchTypes
+LANGUAGE sql STABLE AS $$ SELECT * FROM BatchTypes ORDER BY BatchType $$;
+
+-- Batch viewer: one batch with its type.
+CREATE OR REPLACE FUNCTION GetBatchFromID(BatchID integer)
+RETURNS TABLE (BatchID integer, BatchTypeID integer, BatchType varchar, BatchDate timestamp, BatchDescription varchar, SupportingText text, ClientID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT b.BatchID, b.BatchTypeID, coalesce(t.BatchType, ''), b.BatchDate, b.BatchDescription, b.SupportingText, b.ClientID
+  FROM Batch b LEFT JOIN BatchTypes t ON t.BatchTypeID = b.BatchTypeID WHERE b.BatchID = $1
+$$;
+
+-- Batch viewer: the batches at a level of the tree (0 the company, 1 a division, 2 a client), of a
+-- type (0 all) and, for a date choice other than 0, between the dates; newest first.
+CREATE OR REPLACE FUNCTION LoadBatchJobs(Level integer, ID integer, BatchTypeID integer, DateType integer, StartDate timestamp, EndDate timestamp, AllowCorporate integer)
+RETURNS TABLE (BatchID integer, BatchTypeID integer, BatchType varchar, BatchDate timestamp, BatchDescription varchar, SupportingText text, ClientID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT b.BatchID, b.BatchTypeID, coalesce(t.BatchType, ''), b.BatchDate, b.BatchDescription, b.SupportingText, b.ClientID
+  FROM Batch b LEFT JOIN BatchTypes t ON t.BatchTypeID = b.BatchTypeID LEFT JOIN Clients c ON c.ClientID = b.ClientID
+  WHERE ($1 = 0 OR ($1 = 1 AND c.DivisionID = $2) OR ($1 = 2 AND b.ClientID = $2))
+    AND ($3 = 0 OR b.BatchTypeID = $3)
+    AND ($4 = 0 OR (b.BatchDate >= $5 AND b.BatchDate < $6 + interval '1 day'))
+  ORDER BY b.BatchDate DESC, b.BatchID DESC
+$$;
+
+-- Batch viewer: the AR transactions of a batch, with the client, the home's account number and its
+-- first owner's name.
+CREATE OR REPLACE FUNCTION LoadBatchDetails(BatchID integer, BatchTypeID integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, ClientName varchar, UnitAccountID integer, GroupID integer, AccountNumber varchar,
+  DisplayName varchar, LastName1 varchar, TAcctID integer, PostingCodeID integer, PostingDate timestamp, Amount numeric,
+  AppliedAmount numeric, Description varchar, SupportingText text, ARBasis integer, GLTransactionID integer, PaymentType integer,
+  RefNumber varchar, Source integer, BatchID integer, SplitLinkID integer, Reversed boolean, ReversalID integer, ShowReversal boolean,
+  PartialReversalID integer, PartialCreditReversal boolean, ChangedID integer, ACH boolean, ACHDefID integer, Refund boolean,
+  RefundInvoiceID integer, CCID integer, CostCenterID integer, DelinquencyID integer, InDispute boolean, IsInterest boolean, InterestApplied boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT t.ARTransactionID, t.ClientID, c.ClientName, t.UnitAccountID, ua.GroupID, ua.AccountNumber,
+    (SELECT (k.FirstName || ' ' || k.LastName)::varchar FROM LinkContactToUnitAccount l JOIN Contacts k ON k.ContactID = l.ContactID
+      WHERE l.UnitAccountID = t.UnitAccountID AND NOT l.IsDeleted ORDER BY l.IsOwner DESC, l.ContactID LIMIT 1),
+    (SELECT k.LastName FROM LinkContactToUnitAccount l JOIN Contacts k ON k.ContactID = l.ContactID
+      WHERE l.UnitAccountID = t.UnitAccountID AND NOT l.IsDeleted ORDER BY l.IsOwner DESC, l.ContactID LIMIT 1),
+    t.TAcctID, t.PostingCodeID, t.PostingDate, t.Amount, 0::numeric, t.Description, t.SupportingText, t.ARBasis, t.GLTransactionID,
+    t.PaymentType, t.RefNumber, t.Source, t.BatchID, t.SplitLinkID, t.Reversed, t.ReversalID, t.ShowReversal, t.PartialReversalID,
+    t.PartiallyReversed, t.ChangedID, t.ACH, t.ACHDefID, t.Refund, t.RefundInvoiceID, t.CCID, 0, t.DelinquencyID, t.InDispute,
+    t.IsInterest, t.InterestApplied
+  FROM ARTransactions t JOIN Clients c ON c.ClientID = t.ClientID LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID
+  WHERE t.BatchID = $1 AND NOT t.IsDeleted ORDER BY ua.AccountNumber, t.ARTransactionID
+$$;
+
+-- Batch hierarchy: the clients at the top of the company (DivisionID 0) or of a division, with how
+-- many clients hang under each.
+CREATE OR REPLACE FUNCTION LoadClientsBatch(UserID integer, DivisionID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, ClientCode varchar, DivisionID integer, ParentID integer, ParentType integer, Children integer)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName, c.ClientCode, c.DivisionID, c.ParentID, c.ParentType,
+    (SELECT count(*)::int FROM Clients k WHERE k.ParentID = c.ClientID AND k.ParentType = 1 AND NOT k.IsDeleted)
+  FROM Clients c WHERE NOT c.IsDeleted AND c.ParentType <> 1 AND ($2 = 0 OR c.DivisionID = $2) ORDER BY c.ClientName
+$$;
+
+-- Batch hierarchy: the clients under a parent (a client of the given object type and id).
+CREATE OR REPLACE FUNCTION LoadChildClientsBatch(ParentType integer, ParentID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, ClientCode varchar, DivisionID integer, ParentID integer, ParentType integer, Children integer)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName, c.ClientCode, c.DivisionID, c.ParentID, c.ParentType,
+    (SELECT count(*)::int FROM Clients k WHERE k.ParentID = c.ClientID AND k.ParentType = 1 AND NOT k.IsDeleted)
+  FROM Clients c WHERE NOT c.IsDeleted AND c.ParentID = $2 AND c.ParentType = $1 ORDER BY c.ClientName
+$$;
+
+-- Batch viewer, on opening: batches saved without a client take the client of their transactions.
+CREATE OR REPLACE FUNCTION UpdateBatchClient() RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Batch b SET ClientID = t.ClientID FROM (SELECT DISTINCT ON (BatchID) BatchID, ClientID FROM ARTransactions WHERE BatchID > 0) t
+  WHERE b.BatchID = t.BatchID AND b.ClientID = 0
+$$;

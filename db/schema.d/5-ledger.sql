@@ -74,3 +74,9 @@ CREATE TABLE IF NOT EXISTS AutoRecItems (
   CreatedBy integer, LastModified timestamp, ModifiedBy integer,
   IsDeleted boolean NOT NULL DEFAULT false
 );
+
+-- The kinds of posting batches (billing, lockbox, late fees ...), as the batch viewer lists them.
+CREATE TABLE IF NOT EXISTS BatchTypes (
+  BatchTypeID serial PRIMARY KEY,
+  BatchType varchar(100) NOT NULL
+);
