@@ -451,3 +451,43 @@ LANGUAGE sql AS $$
   UPDATE Batch b SET ClientID = t.ClientID FROM (SELECT DISTINCT ON (BatchID) BatchID, ClientID FROM ARTransactions WHERE BatchID > 0) t
   WHERE b.BatchID = t.BatchID AND b.ClientID = 0
 $$;
+
+-- frmClientClosing: each client's closing day and its last AR, AP and GL closing dates.
+CREATE OR REPLACE FUNCTION LoadClientClosingSettings(UserID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, ClientClosingDay integer, ARClosingDate timestamp, APClosingDate timestamp, GLClosingDate timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName, c.ClientClosingDay,
+    (SELECT max(k.ClosingDate) FROM ClientClosings k WHERE k.ClientID = c.ClientID AND k.ClosingType = 0 AND NOT k.IsDeleted),
+    (SELECT max(k.ClosingDate) FROM ClientClosings k WHERE k.ClientID = c.ClientID AND k.ClosingType = 1 AND NOT k.IsDeleted),
+    (SELECT max(k.ClosingDate) FROM ClientClosings k WHERE k.ClientID = c.ClientID AND k.ClosingType = 2 AND NOT k.IsDeleted)
+  FROM Clients c WHERE NOT c.IsDeleted AND NOT c.InActive ORDER BY c.ClientName
+$$;
+
+-- ClientClosingDetail.Save: closes a period of one type for a client.
+CREATE OR REPLACE FUNCTION SaveClientClosing(ClientID integer, ClosingType integer, ClosingDate timestamp, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO ClientClosings (ClientID, ClosingType, ClosingDate, CreatedBy) VALUES ($1, $2, $3, $4)
+$$;
+
+-- frmReopenPeriods: reopens the closing of a type at the given date, so the one before it is the last again.
+CREATE OR REPLACE FUNCTION RollbackClosing(ClientID integer, ClosingType integer, ClosingDate timestamp) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE ClientClosings k SET IsDeleted = true WHERE k.ClientID = $1 AND k.ClosingType = $2 AND k.ClosingDate = $3 AND NOT k.IsDeleted
+$$;
+
+-- BankTransfer.Save: records whether a transfer's GL transaction is to be, or was, sent to the bank.
+CREATE OR REPLACE FUNCTION WriteBankTransfer(GLTransactionID integer, PostToBank boolean, PostedToBank boolean, UserID integer) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE BankTransfers b SET PostToBank = $2, PostedToBank = $3, LastModified = LOCALTIMESTAMP, ModifiedBy = $4 WHERE b.GLTransactionID = $1;
+  IF NOT FOUND THEN
+    INSERT INTO BankTransfers (GLTransactionID, PostToBank, PostedToBank, CreatedBy) VALUES ($1, $2, $3, $4);
+  END IF;
+END $$;
+
+-- GL viewer: changes the descriptions of a GL line (or, with GLID 0, of every line of the transaction).
+CREATE OR REPLACE FUNCTION UpdateGLItemDescription(TransactionID integer, GLID integer, Description varchar, LongDescription text, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE GeneralLedger g SET Description = $3, LongDescription = $4, LastModified = LOCALTIMESTAMP, ModifiedBy = $5
+  WHERE g.TransactionID = $1 AND ($2 <= 0 OR g.GLID = $2)
+$$;

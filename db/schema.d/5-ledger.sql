@@ -80,3 +80,23 @@ CREATE TABLE IF NOT EXISTS BatchTypes (
   BatchTypeID serial PRIMARY KEY,
   BatchType varchar(100) NOT NULL
 );
+
+-- Closed periods of a client: one row for each closing (ClosingType 0 AR, 1 AP, 2 GL); the latest
+-- of a type is the client's closing date for it, and reopening flags that one deleted.
+CREATE TABLE IF NOT EXISTS ClientClosings (
+  ClientClosingID serial PRIMARY KEY,
+  ClientID integer NOT NULL,
+  ClosingType integer NOT NULL,
+  ClosingDate timestamp NOT NULL,
+  CreatedBy integer, DateCreated timestamp DEFAULT LOCALTIMESTAMP,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+-- Transfers between bank accounts: the transfer's GL transaction, and whether it goes to the bank.
+CREATE TABLE IF NOT EXISTS BankTransfers (
+  BankTransferID serial PRIMARY KEY,
+  GLTransactionID integer NOT NULL,
+  PostToBank boolean NOT NULL DEFAULT false,
+  PostedToBank boolean NOT NULL DEFAULT false,
+  CreatedBy integer, DateCreated timestamp DEFAULT LOCALTIMESTAMP, LastModified timestamp, ModifiedBy integer
+);
