@@ -491,3 +491,94 @@ LANGUAGE sql AS $$
   UPDATE GeneralLedger g SET Description = $3, LongDescription = $4, LastModified = LOCALTIMESTAMP, ModifiedBy = $5
   WHERE g.TransactionID = $1 AND ($2 <= 0 OR g.GLID = $2)
 $$;
+
+-- frmReserveAssetManagement: the client's assets with their type's name, the linked GL account
+-- ("number - name") and the linked home's unit or lot number and address.
+CREATE OR REPLACE FUNCTION LoadAssets(ClientID integer)
+RETURNS TABLE (ID integer, ClientID integer, AssetType integer, PrimaryAssetType integer, AssetFieldType integer, AssetName varchar,
+  BankingBeginDate timestamp, BankingMatureDate timestamp, BankingGLAccountLinkID integer, BankingInterestRate numeric, Notes text,
+  Description text, ReserveReplacementCost numeric, ReserveLifespan varchar, ReserveRemainingTime varchar, ReserveExpiration timestamp,
+  ReserveAllocation numeric, ReserveAllocationType integer, BillableAmountToBill numeric, BillableLinkToUnit integer, MaterialQuantity integer,
+  IsDeleted boolean, AssetTypeName varchar, DisplayName varchar, UnitNumber varchar, LotNumber integer, Address1 varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.ID, a.ClientID, a.AssetType, a.PrimaryAssetType, a.AssetFieldType, a.AssetName, a.BankingBeginDate, a.BankingMatureDate,
+    a.BankingGLAccountLinkID, a.BankingInterestRate, a.Notes, a.Description, a.ReserveReplacementCost, a.ReserveLifespan,
+    a.ReserveRemainingTime, a.ReserveExpiration, a.ReserveAllocation, a.ReserveAllocationType, a.BillableAmountToBill,
+    a.BillableLinkToUnit, a.MaterialQuantity, a.IsDeleted, t.AssetTypeName,
+    CASE WHEN g.AccountID IS NULL THEN NULL ELSE (g.AccountNumber || ' - ' || coalesce(g.AccountName, ''))::varchar END,
+    u.UnitNumber, u.LotNumber, u.Address1
+  FROM Assets a LEFT JOIN AssetTypes t ON t.ID = a.AssetType
+  LEFT JOIN Accounts g ON g.AccountID = a.BankingGLAccountLinkID AND a.BankingGLAccountLinkID > 0
+  LEFT JOIN Units u ON u.UnitID = a.BillableLinkToUnit AND a.BillableLinkToUnit > 0
+  WHERE a.ClientID = $1 AND NOT a.IsDeleted ORDER BY a.PrimaryAssetType, a.AssetName
+$$;
+
+-- Asset.Save: inserts (ID 0) or updates an asset; the id comes back in NewID.
+CREATE OR REPLACE FUNCTION SaveAsset(ID integer, ClientID integer, AssetType integer, PrimaryAssetType integer, AssetFieldType integer,
+  AssetName varchar, BankingBeginDate timestamp, BankingMatureDate timestamp, BankingGLAccountLinkID integer, BankingInterestRate numeric,
+  Notes text, Description text, ReserveReplacementCost numeric, ReserveLifespan varchar, ReserveRemainingTime varchar,
+  ReserveExpiration timestamp, ReserveAllocation numeric, ReserveAllocationType integer, BillableAmountToBill numeric,
+  BillableLinkToUnit integer, MaterialQuantity integer, IsDeleted boolean, UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF $1 > 0 THEN
+    UPDATE Assets a SET ClientID = $2, AssetType = $3, PrimaryAssetType = $4, AssetFieldType = $5, AssetName = $6, BankingBeginDate = $7,
+      BankingMatureDate = $8, BankingGLAccountLinkID = $9, BankingInterestRate = $10, Notes = $11, Description = $12,
+      ReserveReplacementCost = $13, ReserveLifespan = $14, ReserveRemainingTime = $15, ReserveExpiration = $16, ReserveAllocation = $17,
+      ReserveAllocationType = $18, BillableAmountToBill = $19, BillableLinkToUnit = $20, MaterialQuantity = $21, IsDeleted = $22,
+      LastModified = LOCALTIMESTAMP, ModifiedBy = $23
+    WHERE a.ID = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO Assets (ClientID, AssetType, PrimaryAssetType, AssetFieldType, AssetName, BankingBeginDate, BankingMatureDate,
+      BankingGLAccountLinkID, BankingInterestRate, Notes, Description, ReserveReplacementCost, ReserveLifespan, ReserveRemainingTime,
+      ReserveExpiration, ReserveAllocation, ReserveAllocationType, BillableAmountToBill, BillableLinkToUnit, MaterialQuantity, IsDeleted, CreatedBy)
+    VALUES ($2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, $14, $15, $16, $17, $18, $19, $20, $21, $22, $23)
+    RETURNING Assets.ID INTO NewID;
+  END IF;
+END $$;
+
+-- frmAssetEntry: the asset types of a primary type.
+CREATE OR REPLACE FUNCTION LoadAssetTypes(AssetPrimaryType integer)
+RETURNS TABLE (ID integer, AssetTypeName varchar, AssetPrimaryType integer)
+LANGUAGE sql STABLE AS $$
+  SELECT t.ID, t.AssetTypeName, t.AssetPrimaryType FROM AssetTypes t WHERE t.AssetPrimaryType = $1 AND NOT t.IsDeleted ORDER BY t.AssetTypeName
+$$;
+
+-- frmAssetEntry: the fields of the asset types of a primary type.
+CREATE OR REPLACE FUNCTION LoadAssetTypeFields(AssetPrimaryType integer) RETURNS SETOF AssetTypeFields
+LANGUAGE sql STABLE AS $$ SELECT * FROM AssetTypeFields f WHERE f.AssetPrimaryType = $1 ORDER BY f.ParentAssetTypeID, f.ID $$;
+
+-- PrimaryAssetType.Save: inserts (ID 0 or less) or updates an asset type; the id comes back in NewID.
+CREATE OR REPLACE FUNCTION SaveAssetType(ID integer, AssetTypeName varchar, AssetPrimaryType integer, IsDeleted boolean, UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF $1 > 0 THEN
+    UPDATE AssetTypes t SET AssetTypeName = $2, AssetPrimaryType = $3, IsDeleted = $4, LastModified = LOCALTIMESTAMP, ModifiedBy = $5 WHERE t.ID = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO AssetTypes (AssetTypeName, AssetPrimaryType, IsDeleted, CreatedBy) VALUES ($2, $3, $4, $5) RETURNING AssetTypes.ID INTO NewID;
+  END IF;
+END $$;
+
+-- AssetField.Save: inserts (ID 0 or less) or updates a field of an asset type; the id comes back in NewID.
+CREATE OR REPLACE FUNCTION SaveAssetTypeField(ID integer, AssetFieldType integer, AssetPrimaryType integer, DisplayName varchar, Display boolean,
+  ParentAssetTypeID integer, UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF $1 > 0 THEN
+    UPDATE AssetTypeFields f SET AssetFieldType = $2, AssetPrimaryType = $3, DisplayName = $4, Display = $5, ParentAssetTypeID = $6,
+      LastModified = LOCALTIMESTAMP, ModifiedBy = $7 WHERE f.ID = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO AssetTypeFields (AssetFieldType, AssetPrimaryType, DisplayName, Display, ParentAssetTypeID, CreatedBy)
+    VALUES ($2, $3, $4, $5, $6, $7) RETURNING AssetTypeFields.ID INTO NewID;
+  END IF;
+END $$;
+
+-- frmAssetEntry: the client's homes for linking a billable asset.
+CREATE OR REPLACE FUNCTION LoadDisplayUnits(ClientID integer)
+RETURNS TABLE (UnitID integer, UnitNumber varchar, LotNumber integer, Address1 varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT u.UnitID, u.UnitNumber, u.LotNumber, u.Address1 FROM Units u WHERE u.ClientID = $1 AND NOT u.IsDeleted ORDER BY u.LotNumber, u.UnitNumber
+$$;

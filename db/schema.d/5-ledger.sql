@@ -100,3 +100,44 @@ CREATE TABLE IF NOT EXISTS BankTransfers (
   PostedToBank boolean NOT NULL DEFAULT false,
   CreatedBy integer, DateCreated timestamp DEFAULT LOCALTIMESTAMP, LastModified timestamp, ModifiedBy integer
 );
+
+-- A client's assets (banking, billable, material, reserve), their types and the fields each type shows.
+CREATE TABLE IF NOT EXISTS AssetTypes (
+  ID serial PRIMARY KEY,
+  AssetTypeName varchar(255) NOT NULL,
+  AssetPrimaryType integer NOT NULL DEFAULT 0,
+  CreatedBy integer, LastModified timestamp, ModifiedBy integer,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+CREATE TABLE IF NOT EXISTS AssetTypeFields (
+  ID serial PRIMARY KEY,
+  AssetFieldType integer NOT NULL DEFAULT 0,
+  AssetPrimaryType integer NOT NULL DEFAULT 0,
+  DisplayName varchar(255),
+  Display boolean NOT NULL DEFAULT true,
+  ParentAssetTypeID integer NOT NULL DEFAULT 0,
+  CreatedBy integer, LastModified timestamp, ModifiedBy integer
+);
+
+CREATE TABLE IF NOT EXISTS Assets (
+  ID serial PRIMARY KEY,
+  ClientID integer NOT NULL,
+  AssetType integer NOT NULL DEFAULT 0,
+  PrimaryAssetType integer NOT NULL DEFAULT 0,
+  AssetFieldType integer NOT NULL DEFAULT 0,
+  AssetName varchar(255),
+  BankingBeginDate timestamp, BankingMatureDate timestamp,
+  BankingGLAccountLinkID integer NOT NULL DEFAULT 0,
+  BankingInterestRate numeric(19,4) NOT NULL DEFAULT 0,
+  Notes text, Description text,
+  ReserveReplacementCost numeric(19,4) NOT NULL DEFAULT 0,
+  ReserveLifespan varchar(50), ReserveRemainingTime varchar(50), ReserveExpiration timestamp,
+  ReserveAllocation numeric(19,4) NOT NULL DEFAULT 0,
+  ReserveAllocationType integer NOT NULL DEFAULT 0,
+  BillableAmountToBill numeric(19,4) NOT NULL DEFAULT 0,
+  BillableLinkToUnit integer NOT NULL DEFAULT 0,
+  MaterialQuantity integer NOT NULL DEFAULT 0,
+  CreatedBy integer, LastModified timestamp, ModifiedBy integer,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
