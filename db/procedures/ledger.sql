@@ -582,3 +582,36 @@ RETURNS TABLE (UnitID integer, UnitNumber varchar, LotNumber integer, Address1 v
 LANGUAGE sql STABLE AS $$
   SELECT u.UnitID, u.UnitNumber, u.LotNumber, u.Address1 FROM Units u WHERE u.ClientID = $1 AND NOT u.IsDeleted ORDER BY u.LotNumber, u.UnitNumber
 $$;
+
+-- Chart of accounts import: copies the source client's accounts (0: the master chart; AccountIDs, a
+-- comma list, narrows them) into the target client. The target's accounts with no GL lines and on no
+-- invoice line are first flagged deleted (ModifiedBy -2000, as the form's wrapper reads them back);
+-- a source account whose number the target still holds is skipped. With ImportPostingCodes, the
+-- source's posting codes come too, their GL accounts matched by number.
+CREATE OR REPLACE FUNCTION ImportFromMasterChartOfAccounts(SourceClientID integer, TargetClientID integer, ImportPostingCodes integer,
+  Overwrite integer, AccountIDs varchar) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE Accounts a SET IsDeleted = true, LastModified = LOCALTIMESTAMP, ModifiedBy = -2000
+  WHERE a.ClientID = $2 AND NOT a.IsDeleted AND coalesce($4, 1) <> 0
+    AND NOT EXISTS (SELECT 1 FROM GeneralLedger g WHERE g.AccountID = a.AccountID AND NOT g.IsDeleted)
+    AND NOT EXISTS (SELECT 1 FROM InvoiceLineItems l WHERE l.ExpenseGLAccountID = a.AccountID);
+  INSERT INTO Accounts (ClientID, AccountNumber, AccountName, AccountTypeID, AcctCategoryID, DisplayOrder, Description, Reserve, Inactive, CreatedBy)
+  SELECT $2, s.AccountNumber, s.AccountName, s.AccountTypeID, s.AcctCategoryID, s.DisplayOrder, s.Description, s.Reserve, s.Inactive, -2000
+  FROM Accounts s
+  WHERE s.ClientID = $1 AND NOT s.IsDeleted AND NOT s.IsBankLink
+    AND (coalesce($5, '') = '' OR s.AccountID::text = ANY (string_to_array(replace($5, ' ', ''), ',')))
+    AND NOT EXISTS (SELECT 1 FROM Accounts t WHERE t.ClientID = $2 AND t.AccountNumber = s.AccountNumber AND NOT t.IsDeleted)
+  ORDER BY s.AccountNumber;
+  IF coalesce($3, 0) <> 0 THEN
+    INSERT INTO PostingCodes (ClientID, PostingCode, LineItemDescription, DescriptionOfUse, Type, DebitGLAcctID, CreditGLAcctID, Precedence,
+      ApplicationPrecedence, AutoApplyFlag, ACHFlag, LockBoxFlag, LockboxCode, CreatedBy)
+    SELECT $2, p.PostingCode, p.LineItemDescription, p.DescriptionOfUse, p.Type,
+      coalesce((SELECT t.AccountID FROM Accounts d JOIN Accounts t ON t.AccountNumber = d.AccountNumber AND t.ClientID = $2 AND NOT t.IsDeleted WHERE d.AccountID = p.DebitGLAcctID LIMIT 1), 0),
+      coalesce((SELECT t.AccountID FROM Accounts d JOIN Accounts t ON t.AccountNumber = d.AccountNumber AND t.ClientID = $2 AND NOT t.IsDeleted WHERE d.AccountID = p.CreditGLAcctID LIMIT 1), 0),
+      p.Precedence, p.ApplicationPrecedence, p.AutoApplyFlag, p.ACHFlag, p.LockBoxFlag, p.LockboxCode, -2000
+    FROM PostingCodes p
+    WHERE p.ClientID = $1 AND NOT p.IsDeleted
+      AND NOT EXISTS (SELECT 1 FROM PostingCodes q WHERE q.ClientID = $2 AND q.PostingCode = p.PostingCode AND NOT q.IsDeleted);
+  END IF;
+END $$;
