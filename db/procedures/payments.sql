@@ -383,3 +383,178 @@ LANGUAGE sql AS $$
   FROM payments_lockbox_codes() lc JOIN Accounts a ON a.AccountID = lc.AccountID LEFT JOIN Banks b ON b.BankID = a.BankID
   WHERE lc.LockboxCode = p_lockboxcode;
 $$;
+
+-- ===================================================================== application of payments
+
+-- Each AR transaction with what is still open of it: a charge's amount less what was applied to
+-- it, a payment's (negative) amount plus what of it was applied; reversed and deleted ones left out.
+CREATE OR REPLACE FUNCTION payments_open_items()
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), OpenAmount numeric(19,4), Description varchar, RefNumber varchar,
+               Precedence integer, DebitGLAccountID integer, CreditGLAccountID integer, ARBasis integer, IsInterest boolean, IsCurrent boolean,
+               LastApplicationReversal timestamp)
+LANGUAGE sql AS $$
+  SELECT t.ARTransactionID, t.ClientID, t.UnitAccountID, t.TAcctID, t.PostingCodeID, COALESCE(t.CCID, pc.CostCenterID), t.GLTransactionID, t.PostingDate, t.Amount,
+         t.Amount - CASE WHEN t.Amount >= 0
+                         THEN COALESCE((SELECT sum(a.Amount) FROM AppliedPayments a WHERE a.ARTransChargeID = t.ARTransactionID AND NOT COALESCE(a.IsDeleted, false)), 0)
+                         ELSE -COALESCE((SELECT sum(a.Amount) FROM AppliedPayments a WHERE a.ARTransPaymentID = t.ARTransactionID AND NOT COALESCE(a.IsDeleted, false)), 0) END,
+         t.Description, t.RefNumber, COALESCE(pc.Precedence, 0), COALESCE(t.DebitAccountID, pc.DebitGLAcctID), COALESCE(t.CreditAccountID, pc.CreditGLAcctID),
+         COALESCE(t.ARBasis, c.ARBasis), COALESCE(t.IsInterest, false), COALESCE(ua.IsCurrent, true), NULL::timestamp
+  FROM ARTransactions t LEFT JOIN PostingCodes pc ON pc.PostingCodeID = t.PostingCodeID
+  LEFT JOIN Clients c ON c.ClientID = t.ClientID LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID
+  WHERE NOT COALESCE(t.Reversed, false) AND NOT COALESCE(t.IsDeleted, false) AND t.ReversalID IS NULL;
+$$;
+
+-- 070 ARAutomation: open payments (Amount: what is left to apply, negative) of a homeowner account,
+-- a client, or one payment.
+CREATE OR REPLACE FUNCTION payments_open_payments(p_clientid integer, p_unitaccountid integer, p_artransactionid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), PaymentCreditGLAccountID integer, ARBasis integer, LastApplicationReversal timestamp)
+LANGUAGE sql AS $$
+  SELECT o.ARTransactionID, o.ClientID, o.UnitAccountID, o.TAcctID, o.PostingCodeID, o.CostCenterID, o.GLTransactionID, o.PostingDate, o.OpenAmount,
+         o.DebitGLAccountID, o.ARBasis, o.LastApplicationReversal
+  FROM payments_open_items() o
+  WHERE o.Amount < 0 AND o.OpenAmount < 0
+    AND (p_clientid IS NULL OR o.ClientID = p_clientid) AND (p_unitaccountid IS NULL OR o.UnitAccountID = p_unitaccountid)
+    AND (p_artransactionid IS NULL OR o.ARTransactionID = p_artransactionid)
+  ORDER BY o.PostingDate, o.ARTransactionID;
+$$;
+
+-- 070 ARAutomation: open charges (Amount: what is still owed) that payments apply to.
+CREATE OR REPLACE FUNCTION payments_open_debits(p_clientid integer, p_unitaccountid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), Precedence integer, ChargeDebitGLAccountID integer, ChargeCreditGLAccountID integer,
+               DebitGLAccountID integer, CreditGLAccountID integer, LastApplicationReversal timestamp)
+LANGUAGE sql AS $$
+  SELECT o.ARTransactionID, o.ClientID, o.UnitAccountID, o.TAcctID, o.PostingCodeID, o.CostCenterID, o.GLTransactionID, o.PostingDate, o.OpenAmount,
+         o.Precedence, o.DebitGLAccountID, o.CreditGLAccountID, o.DebitGLAccountID, o.CreditGLAccountID, o.LastApplicationReversal
+  FROM payments_open_items() o
+  WHERE o.Amount > 0 AND o.OpenAmount > 0
+    AND (p_clientid IS NULL OR o.ClientID = p_clientid) AND (p_unitaccountid IS NULL OR o.UnitAccountID = p_unitaccountid)
+  ORDER BY o.PostingDate, o.Precedence, o.ARTransactionID;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadUnitAccountPayments(p_unitaccountid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), PaymentCreditGLAccountID integer, ARBasis integer, LastApplicationReversal timestamp)
+LANGUAGE sql AS $$ SELECT * FROM payments_open_payments(NULL, p_unitaccountid, NULL) $$;
+
+CREATE OR REPLACE FUNCTION LoadUnitAccountPaymentsByClient(p_clientid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), PaymentCreditGLAccountID integer, ARBasis integer, LastApplicationReversal timestamp)
+LANGUAGE sql AS $$ SELECT * FROM payments_open_payments(p_clientid, NULL, NULL) $$;
+
+CREATE OR REPLACE FUNCTION LoadUnitAccountPaymentsByClientByARTID(p_clientid integer, p_artransactionid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), PaymentCreditGLAccountID integer, ARBasis integer, LastApplicationReversal timestamp)
+LANGUAGE sql AS $$ SELECT * FROM payments_open_payments(p_clientid, NULL, p_artransactionid) $$;
+
+CREATE OR REPLACE FUNCTION LoadUnitAccountAutoApplyDebits(p_unitaccountid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), Precedence integer, ChargeDebitGLAccountID integer, ChargeCreditGLAccountID integer,
+               DebitGLAccountID integer, CreditGLAccountID integer, LastApplicationReversal timestamp)
+LANGUAGE sql AS $$ SELECT * FROM payments_open_debits(NULL, p_unitaccountid) $$;
+
+CREATE OR REPLACE FUNCTION LoadUnitAccountAutoApplyDebitsByClient(p_clientid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), Precedence integer, ChargeDebitGLAccountID integer, ChargeCreditGLAccountID integer,
+               DebitGLAccountID integer, CreditGLAccountID integer, LastApplicationReversal timestamp)
+LANGUAGE sql AS $$ SELECT * FROM payments_open_debits(p_clientid, NULL) $$;
+
+CREATE OR REPLACE FUNCTION LoadUnitAccountAutoApplyDebitsByUnitAccount(p_clientid integer, p_unitaccountid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), Precedence integer, ChargeDebitGLAccountID integer, ChargeCreditGLAccountID integer,
+               DebitGLAccountID integer, CreditGLAccountID integer, LastApplicationReversal timestamp)
+LANGUAGE sql AS $$ SELECT * FROM payments_open_debits(p_clientid, p_unitaccountid) $$;
+
+-- 070 ARAutomation (lockbox split): a homeowner account's open charges.
+CREATE OR REPLACE FUNCTION LoadOpenChargesByUnitAccount(p_unitaccountid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), Precedence integer, ChargeDebitGLAccountID integer, ChargeCreditGLAccountID integer,
+               DebitGLAccountID integer, CreditGLAccountID integer, LastApplicationReversal timestamp)
+LANGUAGE sql AS $$ SELECT * FROM payments_open_debits(NULL, p_unitaccountid) $$;
+
+-- 070 ARAutomation: the posting codes (PostingCode(row)) of a client that payments apply by.
+CREATE OR REPLACE FUNCTION LoadApplyPaymentsPostingCodes(p_clientid integer)
+RETURNS SETOF PostingCodes LANGUAGE sql AS $$
+  SELECT * FROM PostingCodes WHERE ClientID = p_clientid AND NOT COALESCE(IsDeleted, false) ORDER BY Precedence, PostingCodeID;
+$$;
+
+-- 070 ACHPostingProcess: a client's primary payment posting code (PostingCode(row)).
+CREATE OR REPLACE FUNCTION LoadPrimaryPaymentPostingCodeForClient(p_clientid integer)
+RETURNS SETOF PostingCodes LANGUAGE sql AS $$
+  SELECT * FROM PostingCodes WHERE ClientID = p_clientid AND Type = 1 AND NOT COALESCE(IsDeleted, false)
+  ORDER BY COALESCE(IsPrimaryPayment, false) DESC, COALESCE(LockBoxFlag, false) DESC, PostingCodeID LIMIT 1;
+$$;
+
+-- 070 ARAutomation (rental owners): the rents-received posting codes, of all clients or one.
+CREATE OR REPLACE FUNCTION LoadRentalGroupRentPostingCodes()
+RETURNS SETOF PostingCodes LANGUAGE sql AS $$
+  SELECT * FROM PostingCodes WHERE COALESCE(RentsReceivedType, false) AND NOT COALESCE(IsDeleted, false) ORDER BY ClientID, PostingCodeID;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadRentalGroupRentPostingCodesByClient(p_clientid integer)
+RETURNS SETOF PostingCodes LANGUAGE sql AS $$
+  SELECT * FROM LoadRentalGroupRentPostingCodes() WHERE ClientID = p_clientid;
+$$;
+
+-- 070 ARAutomation: the rents applied on a rental homeowner account that are still to be passed
+-- on to its owner.
+CREATE OR REPLACE FUNCTION GetDataForRentalOwnerTransactions(p_unitaccountid integer, p_clientid integer)
+RETURNS TABLE (ID integer, ARTransactionID integer, ClientID integer, UnitAccountID integer, GroupID integer, CostCenterID integer, PostingCodeID integer,
+               TAcctID integer, Amount numeric(19,4), ARBasis integer, ApplicationDate timestamp, RentalIdentifier varchar)
+LANGUAGE sql AS $$
+  SELECT a.ID, t.ARTransactionID, t.ClientID, t.UnitAccountID, ua.GroupID, t.CCID, t.PostingCodeID, t.TAcctID, a.Amount, COALESCE(t.ARBasis, 0), a.PostingDate, ua.RentalIdentifier
+  FROM AppliedPayments a JOIN ARTransactions t ON t.ARTransactionID = a.ARTransChargeID
+  JOIN PostingCodes pc ON pc.PostingCodeID = t.PostingCodeID AND COALESCE(pc.RentsReceivedType, false)
+  JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID
+  WHERE NOT COALESCE(a.IsDeleted, false) AND a.RentalARTransactionID IS NULL
+    AND (COALESCE(p_unitaccountid, 0) = 0 OR t.UnitAccountID = p_unitaccountid) AND (COALESCE(p_clientid, 0) = 0 OR t.ClientID = p_clientid)
+  ORDER BY a.ID;
+$$;
+
+-- 070 ARAutomation: a client's AR accounting basis (0 accrual, 1 cash).
+CREATE OR REPLACE FUNCTION GetARAccountingBasisForClient(p_clientid integer)
+RETURNS TABLE (ARBasis integer) LANGUAGE sql AS $$
+  SELECT COALESCE((SELECT c.ARBasis FROM Clients c WHERE c.ClientID = p_clientid), 0);
+$$;
+
+-- 070 ARAutomation (lockbox split): a new number linking the parts of one split payment.
+CREATE SEQUENCE IF NOT EXISTS payments_splitlink_seq;
+CREATE OR REPLACE FUNCTION GetNextSplitLinkID()
+RETURNS TABLE (SplitLinkID integer) LANGUAGE sql AS $$
+  SELECT GREATEST(nextval('payments_splitlink_seq')::integer, COALESCE((SELECT max(t.SplitLinkID) + 1 FROM ARTransactions t), 1));
+$$;
+
+-- 070 ARAutomation (clean-up after applying): where more was applied to a charge or from a payment
+-- than it holds, the latest applications are cut back; the cut rows take the given batch number.
+CREATE OR REPLACE FUNCTION DIAG_FixOverApplicationsByClient(p_clientid integer, p_batch integer)
+RETURNS void LANGUAGE plpgsql AS $$
+DECLARE r record; ap record; excess numeric(19,4);
+BEGIN
+  FOR r IN SELECT o.ARTransactionID, o.Amount, o.OpenAmount FROM payments_open_items() o
+           WHERE o.ClientID = p_clientid AND ((o.Amount > 0 AND o.OpenAmount < 0) OR (o.Amount < 0 AND o.OpenAmount > 0)) LOOP
+    excess := abs(r.OpenAmount);
+    FOR ap IN SELECT x.ID, x.Amount FROM AppliedPayments x WHERE NOT COALESCE(x.IsDeleted, false) AND x.Amount > 0
+                AND ((r.Amount > 0 AND x.ARTransChargeID = r.ARTransactionID) OR (r.Amount < 0 AND x.ARTransPaymentID = r.ARTransactionID))
+              ORDER BY x.PostingDate DESC, x.ID DESC LOOP
+      EXIT WHEN excess <= 0;
+      UPDATE AppliedPayments SET Amount = ap.Amount - LEAST(ap.Amount, excess), IsDeleted = (ap.Amount <= excess) WHERE ID = ap.ID;
+      excess := excess - LEAST(ap.Amount, excess);
+    END LOOP;
+  END LOOP;
+END $$;
+
+-- frmRefund: a homeowner account's payments on a transaction account that are not all applied
+-- (ARTransaction(row, 1) with Applied).
+CREATE OR REPLACE FUNCTION LoadUnappliedPayments(p_tacctid integer, p_unitaccountid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, PostingCode varchar, CCID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), Description varchar, RefNumber varchar, PaymentType integer, Applied numeric(19,4),
+               Reversed boolean, ReversalID integer, BatchID integer, Source integer, ARBasis integer, DateCreated timestamp)
+LANGUAGE sql AS $$
+  SELECT t.ARTransactionID, t.ClientID, t.UnitAccountID, t.TAcctID, t.PostingCodeID, pc.PostingCode, t.CCID, t.CCID, t.GLTransactionID, t.PostingDate, t.Amount,
+         t.Description, t.RefNumber, t.PaymentType, o.OpenAmount - t.Amount, COALESCE(t.Reversed, false), t.ReversalID, t.BatchID, t.Source, t.ARBasis, t.DateCreated
+  FROM payments_open_items() o JOIN ARTransactions t ON t.ARTransactionID = o.ARTransactionID LEFT JOIN PostingCodes pc ON pc.PostingCodeID = t.PostingCodeID
+  WHERE o.UnitAccountID = p_unitaccountid AND (COALESCE(p_tacctid, 0) = 0 OR o.TAcctID = p_tacctid) AND o.Amount < 0 AND o.OpenAmount < 0
+  ORDER BY t.PostingDate, t.ARTransactionID;
+$$;
