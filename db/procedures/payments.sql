@@ -51,11 +51,12 @@ $$;
 -- The columns of Common_Objects.Deposit(row).
 CREATE OR REPLACE FUNCTION payments_deposit_rows()
 RETURNS TABLE (DepositID integer, DepositDate timestamp, ClientID integer, BankAccountID integer, IsOpen boolean,
-               ClientName varchar, AccountName varchar, OpenDate timestamp, UserID integer, DivisionID integer, Total numeric(19,4), ItemCount bigint)
+               ClientName varchar, AccountName varchar, OpenDate timestamp, UserID integer, DivisionID integer, Amount numeric(19,4), ItemCount integer, ContributorCount integer)
 LANGUAGE sql AS $$
   SELECT d.DepositID, d.DepositDate, d.ClientID, d.BankAccountID, d.IsOpen, c.ClientName, a.AccountName, d.OpenDate, d.UserID, c.DivisionID,
          (SELECT COALESCE(sum(i.Amount), 0) FROM DepositItems i WHERE i.DepositID = d.DepositID AND NOT i.IsDeleted),
-         (SELECT count(*) FROM DepositItems i WHERE i.DepositID = d.DepositID AND NOT i.IsDeleted)
+         (SELECT count(*) FROM DepositItems i WHERE i.DepositID = d.DepositID AND NOT i.IsDeleted),
+         (SELECT count(DISTINCT i.Payer) FROM DepositItems i WHERE i.DepositID = d.DepositID AND NOT i.IsDeleted)
   FROM Deposits d LEFT JOIN Clients c ON c.ClientID = d.ClientID LEFT JOIN Accounts a ON a.AccountID = d.BankAccountID
   WHERE NOT d.IsDeleted;
 $$;
@@ -64,7 +65,7 @@ $$;
 -- 1 closed, 2 all.
 CREATE OR REPLACE FUNCTION LoadDeposits(p_divisionid integer, p_clientid integer, p_filter integer, p_userid integer)
 RETURNS TABLE (DepositID integer, DepositDate timestamp, ClientID integer, BankAccountID integer, IsOpen boolean,
-               ClientName varchar, AccountName varchar, OpenDate timestamp, UserID integer, DivisionID integer, Total numeric(19,4), ItemCount bigint)
+               ClientName varchar, AccountName varchar, OpenDate timestamp, UserID integer, DivisionID integer, Amount numeric(19,4), ItemCount integer, ContributorCount integer)
 LANGUAGE sql AS $$
   SELECT * FROM payments_deposit_rows() r
   WHERE (COALESCE(p_clientid, 0) = 0 OR r.ClientID = p_clientid)
@@ -76,7 +77,7 @@ $$;
 -- frmSelectOpenDepositRegister: the open registers of a client and bank account.
 CREATE OR REPLACE FUNCTION LoadOpenDepositsForMultiple(p_clientid integer, p_bankaccountid integer)
 RETURNS TABLE (DepositID integer, DepositDate timestamp, ClientID integer, BankAccountID integer, IsOpen boolean,
-               ClientName varchar, AccountName varchar, OpenDate timestamp, UserID integer, DivisionID integer, Total numeric(19,4), ItemCount bigint)
+               ClientName varchar, AccountName varchar, OpenDate timestamp, UserID integer, DivisionID integer, Amount numeric(19,4), ItemCount integer, ContributorCount integer)
 LANGUAGE sql AS $$
   SELECT * FROM payments_deposit_rows() r
   WHERE r.ClientID = p_clientid AND r.BankAccountID = p_bankaccountid AND r.IsOpen
