@@ -288,7 +288,7 @@ Public Sub LoadPositivePayTypes(ByRef cmb As BMComboBox)
         posPays.Add(New SharedObjects.ComboObj(CInt(r), name))
     Next
     cmb.Items.Add(New SharedObjects.ComboObj(0, "NONE"))
-    cmb.Items.AddRange(posPays.OrderBy(Function(f) f.Text))
+    cmb.Items.AddRange(posPays.OrderBy(Function(f) f.Text).ToArray())
 End Sub
 ''' <summary>
 ''' The values are codes, not display order, and the list is sorted by text before loading. US Bank

@@ -125,24 +125,41 @@ namespace DevExpress.Utils
     }
 
     /// <summary>Serialized images of an ImageCollection, as read from a .resx: a byte array of images, each
-    /// written as a 4-byte length and its PNG bytes (empty: no images).</summary>
+    /// written as a 4-byte length and its PNG bytes (empty: no images), or a serialized WinForms
+    /// ImageListStreamer. Bytes that hold no image in either form give no images.</summary>
     [Serializable, TypeConverter(typeof(ImageCollectionStreamerConverter))]
     public class ImageCollectionStreamer
     {
         public List<Image> Images { get; } = new List<Image>();
+        static readonly byte[] SerializedHeader = { 0, 1, 0, 0, 0, 0xFF, 0xFF, 0xFF, 0xFF };
         public static ImageCollectionStreamer FromBytes(byte[] data)
         {
             var s = new ImageCollectionStreamer();
             int pos = 0;
-            while (data != null && pos + 4 <= data.Length)
+            try
             {
-                int len = BitConverter.ToInt32(data, pos); pos += 4;
-                if (len <= 0 || pos + len > data.Length) break;
-                using (var ms = new System.IO.MemoryStream(data, pos, len)) using (var img = Image.FromStream(ms)) s.Images.Add(new Bitmap(img));
-                pos += len;
+                if (data != null && data.Length > SerializedHeader.Length && StartsWithHeader(data))
+                {
+                    using (var ms = new System.IO.MemoryStream(data)) using (var list = new ImageList())
+                        if (new System.Runtime.Serialization.Formatters.Binary.BinaryFormatter().Deserialize(ms) is ImageListStreamer streamer)
+                        {
+                            list.ImageStream = streamer;
+                            foreach (Image img in list.Images) s.Images.Add(new Bitmap(img));
+                        }
+                    return s;
+                }
+                while (data != null && pos + 4 <= data.Length)
+                {
+                    int len = BitConverter.ToInt32(data, pos); pos += 4;
+                    if (len <= 0 || pos + len > data.Length) break;
+                    using (var ms = new System.IO.MemoryStream(data, pos, len)) using (var img = Image.FromStream(ms)) s.Images.Add(new Bitmap(img));
+                    pos += len;
+                }
             }
+            catch (Exception e) when (e is ArgumentException || e is System.Runtime.Serialization.SerializationException) { }
             return s;
         }
+        static bool StartsWithHeader(byte[] data) { for (int i = 0; i < SerializedHeader.Length; i++) if (data[i] != SerializedHeader[i]) return false; return true; }
     }
 
     public class ImageCollectionStreamerConverter : TypeConverter

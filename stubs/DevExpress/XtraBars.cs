@@ -63,7 +63,11 @@ namespace DevExpress.XtraBars
         }
         /// <summary>The dock control's look; its back colour paints the area behind the bars.</summary>
         public AppearanceObject Appearance { get; } = new AppearanceObject();
-        public BarManager Manager { get; set; }
+        BarManager manager;
+        /// <summary>The manager whose bars stand in this dock control; its bars are placed again when
+        /// the manager or the Dock is set (a designer may set them after the bars' DockStyle).</summary>
+        public BarManager Manager { get => manager; set { manager = value; manager?.PlaceBars(); } }
+        protected override void OnDockChanged(EventArgs e) { base.OnDockChanged(e); manager?.PlaceBars(); }
     }
 
     /// <summary>A dock control the form places itself (in any container); a bar whose
@@ -73,6 +77,7 @@ namespace DevExpress.XtraBars
     public class BarDockControls : IEnumerable<BarDockControl>
     {
         internal readonly List<BarDockControl> list = new List<BarDockControl>();
+        internal BarManager manager;
         bool madeByManager = true;
         /// <summary>A form's designer adds its own four dock controls; they take the place of the ones the
         /// manager made.</summary>
@@ -85,6 +90,8 @@ namespace DevExpress.XtraBars
                 madeByManager = false;
             }
             if (control != null && !list.Contains(control)) list.Add(control);
+            if (control != null && control.Manager == null) control.Manager = manager;
+            manager?.PlaceBars();
         }
         public int Count => list.Count;
         public BarDockControl this[int index] => list[index];
@@ -104,7 +111,11 @@ namespace DevExpress.XtraBars
                 DockControls.list.Add(new BarDockControl { Dock = d, Manager = this, CausesValidation = false });
             Bars = new Bars(this);
             Items = new BarManagerItems(this);
+            DockControls.manager = this;
         }
+        /// <summary>Puts each bar in the dock control for its DockStyle, whatever the order in which
+        /// the bars and dock controls were set up.</summary>
+        internal void PlaceBars() { if (Bars != null) foreach (Bar b in Bars) b.Place(); }
         public BarManager(IContainer container) : this() { container?.Add(this); }
         /// <summary>Closes the popup menus of this manager that are open.</summary>
         public void CloseMenus() { foreach (var m in PopupMenu.Shown.Where(m => m.Manager == this).ToList()) m.HidePopup(); }
@@ -142,7 +153,8 @@ namespace DevExpress.XtraBars
                 if (form == value) return;
                 if (form != null) foreach (var d in DockControls) if (d.Parent == form) form.Controls.Remove(d);
                 form = value;
-                if (form != null) foreach (var d in DockControls) if (!(d is StandaloneBarDockControl)) form.Controls.Add(d);
+                // a TabControl holds only TabPages: there the dock controls stay where the code puts them
+                if (form != null && !(form is TabControl)) foreach (var d in DockControls) if (!(d is StandaloneBarDockControl)) form.Controls.Add(d);
                 HookShortcuts();
             }
         }
@@ -314,10 +326,11 @@ namespace DevExpress.XtraBars
         public StandaloneBarDockControl StandaloneBarDockControl { get => standalone; set { standalone = value; Place(); } }
         /// <summary>The sides the bar may dock to.</summary>
         public BarCanDockStyle CanDockStyle { get; set; } = BarCanDockStyle.All;
-        void Place()
+        internal void Place()
         {
-            Strip.Parent?.Controls.Remove(Strip);
             var dock = standalone ?? manager?.DockControls[dockStyle];
+            if (Strip.Parent == dock) return;
+            Strip.Parent?.Controls.Remove(Strip);
             if (dock != null) dock.Controls.Add(Strip);
         }
         /// <summary>Shows an item on this bar and returns the new link.</summary>
