@@ -3,3 +3,559 @@
 -- SELECT * FROM name(a, b), binding parameters by position; output parameters are read from the
 -- columns of the same name. Each is written from what its callers send and read. Loaded by
 -- db/setup.sh after db/schema.sql.
+
+-- ===================================================================== deposits
+
+-- frmSelectOpenDepositRegister / frmDepositsViewer (New): opens a new deposit register for the
+-- client and bank GL account; output DepositID.
+CREATE OR REPLACE FUNCTION CreateNewDepositRegister(p_clientid integer, p_bankaccountid integer, p_userid integer, p_allowmultiple boolean)
+RETURNS TABLE (DepositID integer) LANGUAGE sql AS $$
+  INSERT INTO Deposits (ClientID, BankAccountID, UserID, IsOpen, OpenDate, CreatedBy)
+  VALUES (p_clientid, p_bankaccountid, p_userid, true, LOCALTIMESTAMP, p_userid)
+  RETURNING DepositID;
+$$;
+
+-- The open registers of a client and bank account (for the user when several may be open).
+CREATE OR REPLACE FUNCTION payments_open_deposits(p_clientid integer, p_bankaccountid integer, p_userid integer, p_allowmultiple boolean)
+RETURNS SETOF integer LANGUAGE sql AS $$
+  SELECT d.DepositID FROM Deposits d
+  WHERE d.ClientID = p_clientid AND d.BankAccountID = p_bankaccountid AND d.IsOpen AND NOT d.IsDeleted
+    AND (NOT COALESCE(p_allowmultiple, false) OR d.UserID = p_userid)
+  ORDER BY d.DepositID;
+$$;
+
+-- DepositBucket (deposit entry): the open register a posted deposit goes on; with one register a
+-- client and bank account, one is opened when none is; 0 lets the user choose among several.
+CREATE OR REPLACE FUNCTION GetOpenDepositID2(p_clientid integer, p_bankaccountid integer, p_userid integer, p_allowmultiple boolean, p_transactionid integer)
+RETURNS TABLE (DepositID integer) LANGUAGE plpgsql AS $$
+DECLARE n integer; id integer;
+BEGIN
+  SELECT count(*), min(x) INTO n, id FROM payments_open_deposits(p_clientid, p_bankaccountid, p_userid, p_allowmultiple) x;
+  IF n = 0 AND NOT COALESCE(p_allowmultiple, false) THEN
+    SELECT c.DepositID INTO id FROM CreateNewDepositRegister(p_clientid, p_bankaccountid, p_userid, p_allowmultiple) c;
+  ELSIF n <> 1 THEN
+    id := 0;
+  END IF;
+  RETURN QUERY SELECT COALESCE(id, 0);
+END $$;
+
+-- frmDepositItems (Reopen): whether the register may open again, i.e. no other register of its
+-- client and bank account is open (of the same user when several may be open).
+CREATE OR REPLACE FUNCTION CheckAllowDepositReopen(p_depositid integer, p_allowmultiple boolean, p_userid integer)
+RETURNS TABLE (AllowReopen boolean) LANGUAGE sql AS $$
+  SELECT NOT EXISTS (SELECT 1 FROM Deposits o JOIN Deposits d ON d.DepositID = p_depositid
+                     WHERE o.DepositID <> d.DepositID AND o.ClientID = d.ClientID AND o.BankAccountID = d.BankAccountID
+                       AND o.IsOpen AND NOT o.IsDeleted AND (NOT COALESCE(p_allowmultiple, false) OR o.UserID = p_userid));
+$$;
+
+-- The columns of Common_Objects.Deposit(row).
+CREATE OR REPLACE FUNCTION payments_deposit_rows()
+RETURNS TABLE (DepositID integer, DepositDate timestamp, ClientID integer, BankAccountID integer, IsOpen boolean,
+               ClientName varchar, AccountName varchar, OpenDate timestamp, UserID integer, DivisionID integer, Amount numeric(19,4), ItemCount integer, ContributorCount integer)
+LANGUAGE sql AS $$
+  SELECT d.DepositID, d.DepositDate, d.ClientID, d.BankAccountID, d.IsOpen, c.ClientName, a.AccountName, d.OpenDate, d.UserID, c.DivisionID,
+         (SELECT COALESCE(sum(i.Amount), 0) FROM DepositItems i WHERE i.DepositID = d.DepositID AND NOT i.IsDeleted),
+         (SELECT count(*) FROM DepositItems i WHERE i.DepositID = d.DepositID AND NOT i.IsDeleted),
+         (SELECT count(DISTINCT i.Payer) FROM DepositItems i WHERE i.DepositID = d.DepositID AND NOT i.IsDeleted)
+  FROM Deposits d LEFT JOIN Clients c ON c.ClientID = d.ClientID LEFT JOIN Accounts a ON a.AccountID = d.BankAccountID
+  WHERE NOT d.IsDeleted;
+$$;
+
+-- frmDepositsViewer: the registers of a client (or of a division's clients, or all); filter 0 open,
+-- 1 closed, 2 all.
+CREATE OR REPLACE FUNCTION LoadDeposits(p_divisionid integer, p_clientid integer, p_filter integer, p_userid integer)
+RETURNS TABLE (DepositID integer, DepositDate timestamp, ClientID integer, BankAccountID integer, IsOpen boolean,
+               ClientName varchar, AccountName varchar, OpenDate timestamp, UserID integer, DivisionID integer, Amount numeric(19,4), ItemCount integer, ContributorCount integer)
+LANGUAGE sql AS $$
+  SELECT * FROM payments_deposit_rows() r
+  WHERE (COALESCE(p_clientid, 0) = 0 OR r.ClientID = p_clientid)
+    AND (COALESCE(p_clientid, 0) <> 0 OR COALESCE(p_divisionid, 0) = 0 OR r.DivisionID = p_divisionid)
+    AND (COALESCE(p_filter, 0) = 2 OR r.IsOpen = (COALESCE(p_filter, 0) = 0))
+  ORDER BY r.ClientName, r.OpenDate DESC, r.DepositID DESC;
+$$;
+
+-- frmSelectOpenDepositRegister: the open registers of a client and bank account.
+CREATE OR REPLACE FUNCTION LoadOpenDepositsForMultiple(p_clientid integer, p_bankaccountid integer)
+RETURNS TABLE (DepositID integer, DepositDate timestamp, ClientID integer, BankAccountID integer, IsOpen boolean,
+               ClientName varchar, AccountName varchar, OpenDate timestamp, UserID integer, DivisionID integer, Amount numeric(19,4), ItemCount integer, ContributorCount integer)
+LANGUAGE sql AS $$
+  SELECT * FROM payments_deposit_rows() r
+  WHERE r.ClientID = p_clientid AND r.BankAccountID = p_bankaccountid AND r.IsOpen
+  ORDER BY r.DepositID;
+$$;
+
+-- frmDepositItems (Add): items removed from the registers of a client and bank account, which
+-- may be put on a register again (Common_Objects.DepositItem(row)).
+CREATE OR REPLACE FUNCTION GetDeletedDepositItems(p_clientid integer, p_bankaccountid integer)
+RETURNS TABLE (DepositItemID integer, DepositID integer, GLTransactionID integer, Amount numeric(19,4), Payer varchar, CheckNumber varchar, DateCreated timestamp)
+LANGUAGE sql AS $$
+  SELECT i.DepositItemID, i.DepositID, i.GLTransactionID, i.Amount, i.Payer, i.CheckNumber, i.DateCreated
+  FROM DepositItems i JOIN Deposits d ON d.DepositID = i.DepositID
+  WHERE i.IsDeleted AND d.ClientID = p_clientid AND d.BankAccountID = p_bankaccountid
+  ORDER BY i.DateCreated, i.DepositItemID;
+$$;
+
+-- frmDepositItems (Add): a removed item back onto a register.
+CREATE OR REPLACE FUNCTION ReopenDepositItem(p_depositid integer, p_deposititemid integer, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE DepositItems SET DepositID = p_depositid, IsDeleted = false, LastModified = LOCALTIMESTAMP, ModifiedBy = p_userid
+  WHERE DepositItemID = p_deposititemid;
+$$;
+
+-- frmDepositItems (Move): an item onto another open register.
+CREATE OR REPLACE FUNCTION MigrateDepositItem(p_deposititemid integer, p_depositid integer, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE DepositItems SET DepositID = p_depositid, LastModified = LOCALTIMESTAMP, ModifiedBy = p_userid
+  WHERE DepositItemID = p_deposititemid;
+$$;
+
+-- frmDepositItems (deposit slip): the bank account's number and routing number, and the client's name.
+CREATE OR REPLACE FUNCTION LoadDepositSlipInfo(p_bankaccountid integer)
+RETURNS TABLE (BankAccountNumber varchar, DepositRoutingNumber varchar, ClientName varchar)
+LANGUAGE sql AS $$
+  SELECT a.BankAccountNumber, b.DepositRoutingNumber, c.ClientName
+  FROM Accounts a LEFT JOIN Banks b ON b.BankID = a.BankID LEFT JOIN Clients c ON c.ClientID = a.ClientID
+  WHERE a.AccountID = p_bankaccountid;
+$$;
+
+-- frmDepositSlipLayouts: the deposit slip layouts (Common_Objects.DepositSlipSetting(row)).
+CREATE OR REPLACE FUNCTION LoadDepositSlipSettings()
+RETURNS SETOF DepositSlipSettings LANGUAGE sql AS $$
+  SELECT * FROM DepositSlipSettings WHERE NOT COALESCE(IsDeleted, false) ORDER BY Name;
+$$;
+
+-- frmSelectItemsForDeposit: a homeowner account's payments not yet on a deposit register.
+CREATE OR REPLACE FUNCTION GetUnitAccountItemsToAddToDeposit(p_unitaccountid integer)
+RETURNS TABLE (ARTransactionID integer, GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), CheckNumber varchar, Description varchar, Payer varchar)
+LANGUAGE sql AS $$
+  SELECT t.ARTransactionID, t.GLTransactionID, t.PostingDate, abs(t.Amount), t.RefNumber, t.Description,
+         (SELECT c.FirstName || ' ' || c.LastName FROM LinkContactToUnitAccount l JOIN Contacts c ON c.ContactID = l.ContactID
+          WHERE l.UnitAccountID = t.UnitAccountID ORDER BY c.ContactID LIMIT 1)
+  FROM ARTransactions t
+  WHERE t.UnitAccountID = p_unitaccountid AND t.PaymentType = 1 AND NOT COALESCE(t.Reversed, false) AND NOT COALESCE(t.IsDeleted, false)
+    AND NOT EXISTS (SELECT 1 FROM DepositItems i WHERE i.GLTransactionID = t.GLTransactionID AND NOT i.IsDeleted)
+  ORDER BY t.PostingDate, t.ARTransactionID;
+$$;
+
+-- PendingDepositsCollection: the date a payment applied to a charge posts on: the later of the
+-- payment's and the charge's dates, and after the last AR closing.
+CREATE OR REPLACE FUNCTION GetCorrectPostingDateForCharge(p_artransactionid integer, p_paymentdate timestamp, p_lastclosingdate timestamp)
+RETURNS TABLE (PostingDate timestamp) LANGUAGE sql AS $$
+  SELECT GREATEST(p_paymentdate,
+                  (SELECT t.PostingDate FROM ARTransactions t WHERE t.ARTransactionID = p_artransactionid),
+                  p_lastclosingdate + interval '1 day');
+$$;
+
+-- frmDepositEntryBatchViewer: the entries of a deposit entry batch (one GL transaction).
+CREATE OR REPLACE FUNCTION LoadDepositEntryBatch(p_gltransactionid integer)
+RETURNS TABLE (Post boolean, TransactionAccount varchar, PostingCode varchar, CostCenter varchar, PostingDate timestamp, RefNumber varchar,
+               Amount numeric(19,4), Description varchar, DepositSlip boolean, Client varchar, Owner varchar, Address varchar, AccountNumber varchar,
+               DebitGLAccount varchar, CreditGLAccount varchar, ClientID integer, ContactID integer, DepositType integer, TAcctID integer,
+               PostingCodeID integer, CostCenterID integer, DebitGLAccountID integer, CreditGLAccountID integer, UnitAccountID integer, RefID integer, Reversed boolean)
+LANGUAGE sql AS $$
+  SELECT false, ta.TAcctName, pc.PostingCode, cc.CostCenterName, t.PostingDate, t.RefNumber, t.Amount, t.Description,
+         EXISTS (SELECT 1 FROM DepositItems i WHERE i.GLTransactionID = t.GLTransactionID AND NOT i.IsDeleted),
+         c.ClientName, (SELECT ct.FirstName || ' ' || ct.LastName FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID
+                         WHERE l.UnitAccountID = t.UnitAccountID ORDER BY ct.ContactID LIMIT 1),
+         u.Address1, ua.AccountNumber, da.AccountName, ca.AccountName, t.ClientID,
+         (SELECT l.ContactID FROM LinkContactToUnitAccount l WHERE l.UnitAccountID = t.UnitAccountID ORDER BY l.ContactID LIMIT 1),
+         t.PaymentType, t.TAcctID, t.PostingCodeID, t.CCID, t.DebitAccountID, t.CreditAccountID, t.UnitAccountID, t.ARTransactionID, COALESCE(t.Reversed, false)
+  FROM ARTransactions t
+  LEFT JOIN Clients c ON c.ClientID = t.ClientID
+  LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  LEFT JOIN TransactionAccounts ta ON ta.TAcctID = t.TAcctID LEFT JOIN PostingCodes pc ON pc.PostingCodeID = t.PostingCodeID
+  LEFT JOIN CostCenters cc ON cc.CostCenterID = t.CCID
+  LEFT JOIN Accounts da ON da.AccountID = t.DebitAccountID LEFT JOIN Accounts ca ON ca.AccountID = t.CreditAccountID
+  WHERE t.GLTransactionID = p_gltransactionid
+  ORDER BY t.ARTransactionID;
+$$;
+
+-- frmDepositEntryBatchViewer: the batch's report, as HTML (empty when the batch has no entries).
+CREATE OR REPLACE FUNCTION GetBatchReport(p_gltransactionid integer)
+RETURNS TABLE (ReportHTML text) LANGUAGE sql AS $$
+  SELECT CASE WHEN count(*) = 0 THEN '' ELSE
+         '<html><body><table><tr><th>Date</th><th>Account</th><th>Reference</th><th>Description</th><th>Amount</th></tr>' ||
+         string_agg('<tr><td>' || to_char(b.PostingDate, 'MM/DD/YYYY') || '</td><td>' || COALESCE(b.AccountNumber, '') || '</td><td>' ||
+                    COALESCE(b.RefNumber, '') || '</td><td>' || COALESCE(b.Description, '') || '</td><td>' || to_char(b.Amount, 'FM999999990.00') || '</td></tr>', '')
+         || '<tr><td colspan="4">Total</td><td>' || to_char(sum(b.Amount), 'FM999999990.00') || '</td></tr></table></body></html>' END
+  FROM LoadDepositEntryBatch(p_gltransactionid) b;
+$$;
+
+-- 089 DepositList: the GL entries into a bank GL account between two dates, with the home they came from.
+CREATE OR REPLACE FUNCTION REPORTS_DepositListing(p_accountid integer, p_startdate timestamp, p_enddate timestamp)
+RETURNS TABLE (GLID integer, PostingDate timestamp, RefNumber varchar, Reversal integer, Amount numeric(19,4), DisplayName varchar, UnitNumber varchar, LotNumber integer)
+LANGUAGE sql AS $$
+  SELECT g.GLID, g.PostingDate, g.RefNumber, CASE WHEN COALESCE(g.Reversal, false) THEN 1 ELSE 0 END, g.Amount,
+         COALESCE((SELECT ct.FirstName || ' ' || ct.LastName FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID
+                   WHERE l.UnitAccountID = g.UnitAccountID ORDER BY ct.ContactID LIMIT 1), g.Description),
+         u.UnitNumber, u.LotNumber
+  FROM GeneralLedger g LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = g.UnitAccountID LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  WHERE g.AccountID = p_accountid AND g.PostingDate BETWEEN p_startdate AND p_enddate AND NOT COALESCE(g.IsDeleted, false)
+  ORDER BY g.PostingDate, g.GLID;
+$$;
+
+-- 089 SecurityDepositReport: each homeowner account's security deposit balance (security-deposit
+-- transaction accounts) as of a date.
+CREATE OR REPLACE FUNCTION REPORT_SecurityDeposits(p_clientid integer, p_asofdate timestamp)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, DisplayName varchar, Address1 varchar, IsCurrent boolean, IsPrimary boolean, SecDepBalance numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT ua.UnitAccountID, ua.AccountNumber,
+         (SELECT ct.FirstName || ' ' || ct.LastName FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID
+          WHERE l.UnitAccountID = ua.UnitAccountID ORDER BY ct.ContactID LIMIT 1),
+         u.Address1, NOT ua.IsDeleted, true, sum(t.Amount)
+  FROM ARTransactions t JOIN TransactionAccounts ta ON ta.TAcctID = t.TAcctID AND COALESCE(ta.SecDeposit, false)
+  JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  WHERE t.ClientID = p_clientid AND t.PostingDate <= p_asofdate AND NOT COALESCE(t.IsDeleted, false)
+  GROUP BY ua.UnitAccountID, ua.AccountNumber, u.Address1, ua.IsDeleted
+  HAVING sum(t.Amount) <> 0
+  ORDER BY ua.AccountNumber;
+$$;
+
+-- ===================================================================== lockbox import (019) and validation file (070)
+
+-- 019 frmDefaultImports / frmDataMapperLockbox: the saved import definitions of an import type.
+CREATE OR REPLACE FUNCTION GetDefaultImportDefinitions(p_importtypeid integer)
+RETURNS TABLE (ImportDefinitionID integer, ImportTypeID integer, DefinitionName varchar, DefinitionBlob bytea)
+LANGUAGE sql AS $$
+  SELECT d.ImportDefinitionID, d.ImportTypeID, d.DefinitionName, d.DefinitionBlob FROM DefaultImportDefinitions d
+  WHERE d.ImportTypeID = p_importtypeid ORDER BY d.DefinitionName;
+$$;
+
+-- 019 frmDefaultImports: a new default definition (its document is uploaded after); output NewID.
+CREATE OR REPLACE FUNCTION SaveDefaultImportDefinition(p_importtypeid integer, p_name varchar)
+RETURNS TABLE (NewID integer) LANGUAGE sql AS $$
+  INSERT INTO DefaultImportDefinitions (ImportTypeID, DefinitionName) VALUES (p_importtypeid, p_name) RETURNING ImportDefinitionID;
+$$;
+
+-- 019 frmDefaultImports (Delete).
+CREATE OR REPLACE FUNCTION DeleteDefaultImportDefinitions(p_importdefinitionid integer)
+RETURNS void LANGUAGE sql AS $$
+  DELETE FROM DefaultImportDefinitions WHERE ImportDefinitionID = p_importdefinitionid;
+$$;
+
+-- 019 Import: a client's account number setting, AR basis and whether addresses extend to units (outputs).
+CREATE OR REPLACE FUNCTION GetClientImportDetail(p_clientid integer)
+RETURNS TABLE (AcctSetting integer, ARBasis integer, ExtendAddressToUnits integer) LANGUAGE sql AS $$
+  SELECT COALESCE(c.AccountNumberSetting, 0), COALESCE(c.ARBasis, 0), CASE WHEN COALESCE(c.ExtendAddressToUnits, false) THEN 1 ELSE 0 END
+  FROM Clients c WHERE c.ClientID = p_clientid;
+$$;
+
+-- The bank GL account and bank of a lockbox code (the lockbox payment posting code's debit account).
+CREATE OR REPLACE FUNCTION payments_lockbox_codes()
+RETURNS TABLE (PostingCodeID integer, ClientID integer, LockboxCode varchar, PostingCode varchar, TAcctID integer, AccountID integer, BankID integer)
+LANGUAGE sql AS $$
+  SELECT pc.PostingCodeID, pc.ClientID, pc.LockboxCode, pc.PostingCode, pc.TAcctID, pc.DebitGLAcctID, a.BankID
+  FROM PostingCodes pc LEFT JOIN Accounts a ON a.AccountID = pc.DebitGLAcctID
+  WHERE COALESCE(pc.LockBoxFlag, false) AND COALESCE(pc.LockboxCode, '') <> '' AND NOT COALESCE(pc.IsDeleted, false);
+$$;
+
+-- The homeowner account an account number names (current number, or a prior one when asked).
+CREATE OR REPLACE FUNCTION payments_unitaccount_by_number(p_clientid integer, p_accountnumber varchar, p_useprior boolean)
+RETURNS integer LANGUAGE sql AS $$
+  SELECT ua.UnitAccountID FROM UnitAccounts ua
+  WHERE ua.ClientID = p_clientid AND NOT ua.IsDeleted
+    AND (ua.AccountNumber = p_accountnumber OR (COALESCE(p_useprior, false) AND ua.PriorAccountNumber = p_accountnumber))
+  ORDER BY (ua.AccountNumber = p_accountnumber) DESC, ua.UnitAccountID LIMIT 1;
+$$;
+
+-- The first owner's name of a homeowner account.
+CREATE OR REPLACE FUNCTION payments_owner_name(p_unitaccountid integer)
+RETURNS varchar LANGUAGE sql AS $$
+  SELECT (COALESCE(c.FirstName || ' ', '') || COALESCE(c.LastName, ''))::varchar FROM LinkContactToUnitAccount l JOIN Contacts c ON c.ContactID = l.ContactID
+  WHERE l.UnitAccountID = p_unitaccountid ORDER BY c.ContactID LIMIT 1;
+$$;
+
+-- 070 AutomatedBankingIntegration.GetLockboxExtraData: where a lockbox payment of an account
+-- number under a lockbox code posts (homeowner account, posting code, transaction account).
+CREATE OR REPLACE FUNCTION LoadPostingInfoByAcctNumAndLockboxCode(p_accountnumber varchar, p_lockboxcode varchar, p_useprior boolean)
+RETURNS TABLE (UnitAccountID integer, Description varchar, PostingCodeID integer, GroupID integer, ClientID integer, ClientName varchar, TAcctID integer, DisplayName varchar)
+LANGUAGE sql AS $$
+  SELECT ua.UnitAccountID, lc.PostingCode, lc.PostingCodeID, ua.GroupID, lc.ClientID, c.ClientName, lc.TAcctID, payments_owner_name(ua.UnitAccountID)
+  FROM payments_lockbox_codes() lc JOIN Clients c ON c.ClientID = lc.ClientID
+  JOIN UnitAccounts ua ON ua.UnitAccountID = payments_unitaccount_by_number(lc.ClientID, p_accountnumber, p_useprior)
+  WHERE lc.LockboxCode = p_lockboxcode
+  LIMIT 1;
+$$;
+
+-- 070 LockboxValidationFile / ACH: each client's lockbox payment posting codes.
+CREATE OR REPLACE FUNCTION GetValidationPostingCodes()
+RETURNS TABLE (PostingCodeID integer, ClientID integer, LockboxCode varchar, BankID integer, TAcctID integer)
+LANGUAGE sql AS $$
+  SELECT lc.PostingCodeID, lc.ClientID, lc.LockboxCode, lc.BankID, lc.TAcctID FROM payments_lockbox_codes() lc ORDER BY lc.ClientID, lc.PostingCodeID;
+$$;
+
+-- 070 LockboxValidationFile / Telmevia frmMain: the lockbox payment posting codes on a bank's accounts.
+CREATE OR REPLACE FUNCTION GetValidationPostingCodesByBank(p_bankid integer)
+RETURNS TABLE (PostingCodeID integer, ClientID integer, LockboxCode varchar, BankID integer, TAcctID integer)
+LANGUAGE sql AS $$
+  SELECT g.* FROM GetValidationPostingCodes() g WHERE g.BankID = p_bankid;
+$$;
+
+-- 070 LockboxValidationFile (XML output): how often each homeowner account is billed.
+CREATE OR REPLACE FUNCTION GetValidationFrequency()
+RETURNS TABLE (UnitAccountID integer, Frequency integer) LANGUAGE sql AS $$
+  SELECT b.UnitAccountID, min(b.Frequency) FROM BillingRecords b WHERE NOT COALESCE(b.IsDeleted, false) GROUP BY b.UnitAccountID;
+$$;
+
+-- 070 LockboxValidationFile (XML output): a client's billing records.
+CREATE OR REPLACE FUNCTION GetValidationBillingRecords(p_clientid integer)
+RETURNS TABLE (BillingRecordID integer, UnitAccountID integer, PostingCodeID integer, TAcctID integer, Amount numeric(19,4), Frequency integer, StartDate timestamp, EndDate timestamp, CalcType integer)
+LANGUAGE sql AS $$
+  SELECT b.BillingRecordID, b.UnitAccountID, b.PostingCodeID, b.TAcctID, b.Amount, b.Frequency, b.StartDate, b.EndDate, b.CalcType
+  FROM BillingRecords b JOIN UnitAccounts ua ON ua.UnitAccountID = b.UnitAccountID
+  WHERE ua.ClientID = p_clientid AND NOT COALESCE(b.IsDeleted, false) ORDER BY b.UnitAccountID, b.BillingRecordID;
+$$;
+
+-- 070 LockboxValidationFile: a client's transaction accounts, the default first.
+CREATE OR REPLACE FUNCTION LoadClientValidationTransactionAccounts(p_clientid integer)
+RETURNS TABLE (ClientID integer, SystemTAcctID integer, TAcctID integer, TAcctName varchar)
+LANGUAGE sql AS $$
+  SELECT ta.ClientID, ta.TAcctID, ta.TAcctID, ta.TAcctName FROM TransactionAccounts ta
+  WHERE ta.ClientID = p_clientid AND NOT COALESCE(ta.IsDeleted, false)
+  ORDER BY COALESCE(ta.IsDefault, false) DESC, ta.TAcctID;
+$$;
+
+-- 070 LockboxValidationFile: one row per homeowner account of a client with its owners, address,
+-- lockbox code (of the given posting code) and balance; prior owners only when asked.
+CREATE OR REPLACE FUNCTION payments_validation_rows(p_clientid integer, p_postingcodeid integer, p_prior boolean)
+RETURNS TABLE (ClientID integer, ClientName varchar, BankID integer, UnitAccountID integer, UnitID integer, GroupID integer, ContactID integer,
+               AccountNumber varchar, PriorAccountNumber varchar, AccountNumber2 varchar, LockBoxID varchar, LockboxCode varchar,
+               Entity varchar, DisplayName varchar, FirstName1 varchar, LastName1 varchar, FirstName2 varchar, LastName2 varchar, Email varchar,
+               UnitNumber varchar, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar, Country varchar,
+               MailingAddress varchar, MailingAddress2 varchar, MailingUnitNumber varchar, MailingCity varchar, MailingState varchar, MailingZip varchar, MailingCountry varchar,
+               Balance numeric(19,4), NextDuesAmount numeric(19,4), Hold boolean, TAcctID integer, AccountNumbersRun integer)
+LANGUAGE sql AS $$
+  SELECT ua.ClientID, c.ClientName, lc.BankID, ua.UnitAccountID, ua.UnitID, ua.GroupID, c1.ContactID,
+         ua.AccountNumber, ua.PriorAccountNumber, ua.AccountNumber2, lc.LockboxCode, lc.LockboxCode,
+         NULL::varchar, payments_owner_name(ua.UnitAccountID), c1.FirstName, c1.LastName, c2.FirstName, c2.LastName, NULL::varchar,
+         u.UnitNumber, u.Address1, u.Address2, u.City, u.State, u.ZipCode, 'USA',
+         u.Address1, u.Address2, u.UnitNumber, u.City, u.State, u.ZipCode, 'USA',
+         COALESCE((SELECT sum(t.Amount) FROM ARTransactions t WHERE t.UnitAccountID = ua.UnitAccountID AND NOT COALESCE(t.IsDeleted, false)), 0),
+         COALESCE((SELECT sum(b.Amount) FROM BillingRecords b WHERE b.UnitAccountID = ua.UnitAccountID AND NOT COALESCE(b.IsDeleted, false)), 0),
+         false, lc.TAcctID, 0
+  FROM UnitAccounts ua JOIN Clients c ON c.ClientID = ua.ClientID
+  LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  LEFT JOIN payments_lockbox_codes() lc ON lc.PostingCodeID = p_postingcodeid
+  LEFT JOIN LATERAL (SELECT ct.* FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID WHERE l.UnitAccountID = ua.UnitAccountID ORDER BY ct.ContactID LIMIT 1) c1 ON true
+  LEFT JOIN LATERAL (SELECT ct.* FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID WHERE l.UnitAccountID = ua.UnitAccountID ORDER BY ct.ContactID OFFSET 1 LIMIT 1) c2 ON true
+  WHERE ua.ClientID = p_clientid AND NOT ua.IsDeleted AND COALESCE(ua.IsCurrent, true) <> COALESCE(p_prior, false)
+  ORDER BY ua.AccountNumber;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadLockboxVerificationDataByClient(p_clientid integer, p_postingcodeid integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, BankID integer, UnitAccountID integer, UnitID integer, GroupID integer, ContactID integer,
+               AccountNumber varchar, PriorAccountNumber varchar, AccountNumber2 varchar, LockBoxID varchar, LockboxCode varchar,
+               Entity varchar, DisplayName varchar, FirstName1 varchar, LastName1 varchar, FirstName2 varchar, LastName2 varchar, Email varchar,
+               UnitNumber varchar, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar, Country varchar,
+               MailingAddress varchar, MailingAddress2 varchar, MailingUnitNumber varchar, MailingCity varchar, MailingState varchar, MailingZip varchar, MailingCountry varchar,
+               Balance numeric(19,4), NextDuesAmount numeric(19,4), Hold boolean, TAcctID integer, AccountNumbersRun integer)
+LANGUAGE sql AS $$ SELECT * FROM payments_validation_rows(p_clientid, p_postingcodeid, false) $$;
+
+-- 070 LockboxValidationFile (custom output): prior owners' accounts that still owe.
+CREATE OR REPLACE FUNCTION LoadLockboxVerificationDataByClient_PriorOwnersWithBalanceOnly(p_clientid integer, p_postingcodeid integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, BankID integer, UnitAccountID integer, UnitID integer, GroupID integer, ContactID integer,
+               AccountNumber varchar, PriorAccountNumber varchar, AccountNumber2 varchar, LockBoxID varchar, LockboxCode varchar,
+               Entity varchar, DisplayName varchar, FirstName1 varchar, LastName1 varchar, FirstName2 varchar, LastName2 varchar, Email varchar,
+               UnitNumber varchar, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar, Country varchar,
+               MailingAddress varchar, MailingAddress2 varchar, MailingUnitNumber varchar, MailingCity varchar, MailingState varchar, MailingZip varchar, MailingCountry varchar,
+               Balance numeric(19,4), NextDuesAmount numeric(19,4), Hold boolean, TAcctID integer, AccountNumbersRun integer)
+LANGUAGE sql AS $$ SELECT * FROM payments_validation_rows(p_clientid, p_postingcodeid, true) r WHERE r.Balance > 0 $$;
+
+-- frmGroupLockboxSettings: a group's lockbox codes (GroupLockboxSetting(row)).
+CREATE OR REPLACE FUNCTION LoadGroupLockboxCodes(p_groupid integer)
+RETURNS TABLE (GroupID integer, ClientID integer, PostingCodeID integer, LockboxCode varchar, PostingCode varchar)
+LANGUAGE sql AS $$
+  SELECT g.GroupID, g.ClientID, lc.PostingCodeID, lc.LockboxCode, lc.PostingCode
+  FROM Groups g JOIN payments_lockbox_codes() lc ON lc.ClientID = g.ClientID WHERE g.GroupID = p_groupid ORDER BY lc.LockboxCode;
+$$;
+
+-- 070 AutomatedBankingIntegration.IsValidBankID: 0 invalid, 1 a lockbox bank.
+CREATE OR REPLACE FUNCTION GetIsValidLockboxBank(p_bankid integer)
+RETURNS TABLE (BankValidType integer) LANGUAGE sql AS $$
+  SELECT CASE WHEN EXISTS (SELECT 1 FROM Banks b WHERE b.BankID = p_bankid AND NOT COALESCE(b.IsDeleted, false))
+              AND EXISTS (SELECT 1 FROM payments_lockbox_codes() lc WHERE lc.BankID = p_bankid) THEN 1 ELSE 0 END;
+$$;
+
+-- 070 CaliberGatewayPayLease: the bank and bank account a lockbox code deposits into.
+CREATE OR REPLACE FUNCTION GetBankDetailsFromLockboxCode(p_lockboxcode varchar)
+RETURNS TABLE (Name varchar, BankAccountType varchar, RoutingNumber varchar, BankAccountNumber varchar)
+LANGUAGE sql AS $$
+  SELECT b.Name, 'Checking'::varchar, b.RoutingNumber, a.BankAccountNumber
+  FROM payments_lockbox_codes() lc JOIN Accounts a ON a.AccountID = lc.AccountID LEFT JOIN Banks b ON b.BankID = a.BankID
+  WHERE lc.LockboxCode = p_lockboxcode;
+$$;
+
+-- ===================================================================== application of payments
+
+-- Each AR transaction with what is still open of it: a charge's amount less what was applied to
+-- it, a payment's (negative) amount plus what of it was applied; reversed and deleted ones left out.
+CREATE OR REPLACE FUNCTION payments_open_items()
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), OpenAmount numeric(19,4), Description varchar, RefNumber varchar,
+               Precedence integer, DebitGLAccountID integer, CreditGLAccountID integer, ARBasis integer, IsInterest boolean, IsCurrent boolean,
+               LastApplicationReversal timestamp)
+LANGUAGE sql AS $$
+  SELECT t.ARTransactionID, t.ClientID, t.UnitAccountID, t.TAcctID, t.PostingCodeID, COALESCE(t.CCID, pc.CostCenterID), t.GLTransactionID, t.PostingDate, t.Amount,
+         t.Amount - CASE WHEN t.Amount >= 0
+                         THEN COALESCE((SELECT sum(a.Amount) FROM AppliedPayments a WHERE a.ARTransChargeID = t.ARTransactionID AND NOT COALESCE(a.IsDeleted, false)), 0)
+                         ELSE -COALESCE((SELECT sum(a.Amount) FROM AppliedPayments a WHERE a.ARTransPaymentID = t.ARTransactionID AND NOT COALESCE(a.IsDeleted, false)), 0) END,
+         t.Description, t.RefNumber, COALESCE(pc.Precedence, 0), COALESCE(t.DebitAccountID, pc.DebitGLAcctID), COALESCE(t.CreditAccountID, pc.CreditGLAcctID),
+         COALESCE(t.ARBasis, c.ARBasis), COALESCE(t.IsInterest, false), COALESCE(ua.IsCurrent, true), NULL::timestamp
+  FROM ARTransactions t LEFT JOIN PostingCodes pc ON pc.PostingCodeID = t.PostingCodeID
+  LEFT JOIN Clients c ON c.ClientID = t.ClientID LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID
+  WHERE NOT COALESCE(t.Reversed, false) AND NOT COALESCE(t.IsDeleted, false) AND t.ReversalID IS NULL;
+$$;
+
+-- 070 ARAutomation: open payments (Amount: what is left to apply, negative) of a homeowner account,
+-- a client, or one payment.
+CREATE OR REPLACE FUNCTION payments_open_payments(p_clientid integer, p_unitaccountid integer, p_artransactionid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), PaymentCreditGLAccountID integer, ARBasis integer, LastApplicationReversal timestamp)
+LANGUAGE sql AS $$
+  SELECT o.ARTransactionID, o.ClientID, o.UnitAccountID, o.TAcctID, o.PostingCodeID, o.CostCenterID, o.GLTransactionID, o.PostingDate, o.OpenAmount,
+         o.DebitGLAccountID, o.ARBasis, o.LastApplicationReversal
+  FROM payments_open_items() o
+  WHERE o.Amount < 0 AND o.OpenAmount < 0
+    AND (p_clientid IS NULL OR o.ClientID = p_clientid) AND (p_unitaccountid IS NULL OR o.UnitAccountID = p_unitaccountid)
+    AND (p_artransactionid IS NULL OR o.ARTransactionID = p_artransactionid)
+  ORDER BY o.PostingDate, o.ARTransactionID;
+$$;
+
+-- 070 ARAutomation: open charges (Amount: what is still owed) that payments apply to.
+CREATE OR REPLACE FUNCTION payments_open_debits(p_clientid integer, p_unitaccountid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), Precedence integer, ChargeDebitGLAccountID integer, ChargeCreditGLAccountID integer,
+               DebitGLAccountID integer, CreditGLAccountID integer, LastApplicationReversal timestamp)
+LANGUAGE sql AS $$
+  SELECT o.ARTransactionID, o.ClientID, o.UnitAccountID, o.TAcctID, o.PostingCodeID, o.CostCenterID, o.GLTransactionID, o.PostingDate, o.OpenAmount,
+         o.Precedence, o.DebitGLAccountID, o.CreditGLAccountID, o.DebitGLAccountID, o.CreditGLAccountID, o.LastApplicationReversal
+  FROM payments_open_items() o
+  WHERE o.Amount > 0 AND o.OpenAmount > 0
+    AND (p_clientid IS NULL OR o.ClientID = p_clientid) AND (p_unitaccountid IS NULL OR o.UnitAccountID = p_unitaccountid)
+  ORDER BY o.PostingDate, o.Precedence, o.ARTransactionID;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadUnitAccountPayments(p_unitaccountid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), PaymentCreditGLAccountID integer, ARBasis integer, LastApplicationReversal timestamp)
+LANGUAGE sql AS $$ SELECT * FROM payments_open_payments(NULL, p_unitaccountid, NULL) $$;
+
+CREATE OR REPLACE FUNCTION LoadUnitAccountPaymentsByClient(p_clientid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), PaymentCreditGLAccountID integer, ARBasis integer, LastApplicationReversal timestamp)
+LANGUAGE sql AS $$ SELECT * FROM payments_open_payments(p_clientid, NULL, NULL) $$;
+
+CREATE OR REPLACE FUNCTION LoadUnitAccountPaymentsByClientByARTID(p_clientid integer, p_artransactionid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), PaymentCreditGLAccountID integer, ARBasis integer, LastApplicationReversal timestamp)
+LANGUAGE sql AS $$ SELECT * FROM payments_open_payments(p_clientid, NULL, p_artransactionid) $$;
+
+CREATE OR REPLACE FUNCTION LoadUnitAccountAutoApplyDebits(p_unitaccountid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), Precedence integer, ChargeDebitGLAccountID integer, ChargeCreditGLAccountID integer,
+               DebitGLAccountID integer, CreditGLAccountID integer, LastApplicationReversal timestamp)
+LANGUAGE sql AS $$ SELECT * FROM payments_open_debits(NULL, p_unitaccountid) $$;
+
+CREATE OR REPLACE FUNCTION LoadUnitAccountAutoApplyDebitsByClient(p_clientid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), Precedence integer, ChargeDebitGLAccountID integer, ChargeCreditGLAccountID integer,
+               DebitGLAccountID integer, CreditGLAccountID integer, LastApplicationReversal timestamp)
+LANGUAGE sql AS $$ SELECT * FROM payments_open_debits(p_clientid, NULL) $$;
+
+CREATE OR REPLACE FUNCTION LoadUnitAccountAutoApplyDebitsByUnitAccount(p_clientid integer, p_unitaccountid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), Precedence integer, ChargeDebitGLAccountID integer, ChargeCreditGLAccountID integer,
+               DebitGLAccountID integer, CreditGLAccountID integer, LastApplicationReversal timestamp)
+LANGUAGE sql AS $$ SELECT * FROM payments_open_debits(p_clientid, p_unitaccountid) $$;
+
+-- 070 ARAutomation (lockbox split): a homeowner account's open charges.
+CREATE OR REPLACE FUNCTION LoadOpenChargesByUnitAccount(p_unitaccountid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), Precedence integer, ChargeDebitGLAccountID integer, ChargeCreditGLAccountID integer,
+               DebitGLAccountID integer, CreditGLAccountID integer, LastApplicationReversal timestamp)
+LANGUAGE sql AS $$ SELECT * FROM payments_open_debits(NULL, p_unitaccountid) $$;
+
+-- 070 ARAutomation: the posting codes (PostingCode(row)) of a client that payments apply by.
+CREATE OR REPLACE FUNCTION LoadApplyPaymentsPostingCodes(p_clientid integer)
+RETURNS SETOF PostingCodes LANGUAGE sql AS $$
+  SELECT * FROM PostingCodes WHERE ClientID = p_clientid AND NOT COALESCE(IsDeleted, false) ORDER BY Precedence, PostingCodeID;
+$$;
+
+-- 070 ACHPostingProcess: a client's primary payment posting code (PostingCode(row)).
+CREATE OR REPLACE FUNCTION LoadPrimaryPaymentPostingCodeForClient(p_clientid integer)
+RETURNS SETOF PostingCodes LANGUAGE sql AS $$
+  SELECT * FROM PostingCodes WHERE ClientID = p_clientid AND Type = 1 AND NOT COALESCE(IsDeleted, false)
+  ORDER BY COALESCE(IsPrimaryPayment, false) DESC, COALESCE(LockBoxFlag, false) DESC, PostingCodeID LIMIT 1;
+$$;
+
+-- 070 ARAutomation (rental owners): the rents-received posting codes, of all clients or one.
+CREATE OR REPLACE FUNCTION LoadRentalGroupRentPostingCodes()
+RETURNS SETOF PostingCodes LANGUAGE sql AS $$
+  SELECT * FROM PostingCodes WHERE COALESCE(RentsReceivedType, false) AND NOT COALESCE(IsDeleted, false) ORDER BY ClientID, PostingCodeID;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadRentalGroupRentPostingCodesByClient(p_clientid integer)
+RETURNS SETOF PostingCodes LANGUAGE sql AS $$
+  SELECT * FROM LoadRentalGroupRentPostingCodes() WHERE ClientID = p_clientid;
+$$;
+
+-- 070 ARAutomation: the rents applied on a rental homeowner account that are still to be passed
+-- on to its owner.
+CREATE OR REPLACE FUNCTION GetDataForRentalOwnerTransactions(p_unitaccountid integer, p_clientid integer)
+RETURNS TABLE (ID integer, ARTransactionID integer, ClientID integer, UnitAccountID integer, GroupID integer, CostCenterID integer, PostingCodeID integer,
+               TAcctID integer, Amount numeric(19,4), ARBasis integer, ApplicationDate timestamp, RentalIdentifier varchar)
+LANGUAGE sql AS $$
+  SELECT a.ID, t.ARTransactionID, t.ClientID, t.UnitAccountID, ua.GroupID, t.CCID, t.PostingCodeID, t.TAcctID, a.Amount, COALESCE(t.ARBasis, 0), a.PostingDate, ua.RentalIdentifier
+  FROM AppliedPayments a JOIN ARTransactions t ON t.ARTransactionID = a.ARTransChargeID
+  JOIN PostingCodes pc ON pc.PostingCodeID = t.PostingCodeID AND COALESCE(pc.RentsReceivedType, false)
+  JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID
+  WHERE NOT COALESCE(a.IsDeleted, false) AND a.RentalARTransactionID IS NULL
+    AND (COALESCE(p_unitaccountid, 0) = 0 OR t.UnitAccountID = p_unitaccountid) AND (COALESCE(p_clientid, 0) = 0 OR t.ClientID = p_clientid)
+  ORDER BY a.ID;
+$$;
+
+-- 070 ARAutomation: a client's AR accounting basis (0 accrual, 1 cash).
+CREATE OR REPLACE FUNCTION GetARAccountingBasisForClient(p_clientid integer)
+RETURNS TABLE (ARBasis integer) LANGUAGE sql AS $$
+  SELECT COALESCE((SELECT c.ARBasis FROM Clients c WHERE c.ClientID = p_clientid), 0);
+$$;
+
+-- 070 ARAutomation (lockbox split): a new number linking the parts of one split payment.
+CREATE SEQUENCE IF NOT EXISTS payments_splitlink_seq;
+CREATE OR REPLACE FUNCTION GetNextSplitLinkID()
+RETURNS TABLE (SplitLinkID integer) LANGUAGE sql AS $$
+  SELECT GREATEST(nextval('payments_splitlink_seq')::integer, COALESCE((SELECT max(t.SplitLinkID) + 1 FROM ARTransactions t), 1));
+$$;
+
+-- 070 ARAutomation (clean-up after applying): where more was applied to a charge or from a payment
+-- than it holds, the latest applications are cut back; the cut rows take the given batch number.
+CREATE OR REPLACE FUNCTION DIAG_FixOverApplicationsByClient(p_clientid integer, p_batch integer)
+RETURNS void LANGUAGE plpgsql AS $$
+DECLARE r record; ap record; excess numeric(19,4);
+BEGIN
+  FOR r IN SELECT o.ARTransactionID, o.Amount, o.OpenAmount FROM payments_open_items() o
+           WHERE o.ClientID = p_clientid AND ((o.Amount > 0 AND o.OpenAmount < 0) OR (o.Amount < 0 AND o.OpenAmount > 0)) LOOP
+    excess := abs(r.OpenAmount);
+    FOR ap IN SELECT x.ID, x.Amount FROM AppliedPayments x WHERE NOT COALESCE(x.IsDeleted, false) AND x.Amount > 0
+                AND ((r.Amount > 0 AND x.ARTransChargeID = r.ARTransactionID) OR (r.Amount < 0 AND x.ARTransPaymentID = r.ARTransactionID))
+              ORDER BY x.PostingDate DESC, x.ID DESC LOOP
+      EXIT WHEN excess <= 0;
+      UPDATE AppliedPayments SET Amount = ap.Amount - LEAST(ap.Amount, excess), IsDeleted = (ap.Amount <= excess) WHERE ID = ap.ID;
+      excess := excess - LEAST(ap.Amount, excess);
+    END LOOP;
+  END LOOP;
+END $$;
+
+-- frmRefund: a homeowner account's payments on a transaction account that are not all applied
+-- (ARTransaction(row, 1) with Applied).
+CREATE OR REPLACE FUNCTION LoadUnappliedPayments(p_tacctid integer, p_unitaccountid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, PostingCode varchar, CCID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), Description varchar, RefNumber varchar, PaymentType integer, Applied numeric(19,4),
+               Reversed boolean, ReversalID integer, BatchID integer, Source integer, ARBasis integer, DateCreated timestamp)
+LANGUAGE sql AS $$
+  SELECT t.ARTransactionID, t.ClientID, t.UnitAccountID, t.TAcctID, t.PostingCodeID, pc.PostingCode, t.CCID, t.CCID, t.GLTransactionID, t.PostingDate, t.Amount,
+         t.Description, t.RefNumber, t.PaymentType, o.OpenAmount - t.Amount, COALESCE(t.Reversed, false), t.ReversalID, t.BatchID, t.Source, t.ARBasis, t.DateCreated
+  FROM payments_open_items() o JOIN ARTransactions t ON t.ARTransactionID = o.ARTransactionID LEFT JOIN PostingCodes pc ON pc.PostingCodeID = t.PostingCodeID
+  WHERE o.UnitAccountID = p_unitaccountid AND (COALESCE(p_tacctid, 0) = 0 OR o.TAcctID = p_tacctid) AND o.Amount < 0 AND o.OpenAmount < 0
+  ORDER BY t.PostingDate, t.ARTransactionID;
+$$;
