@@ -875,13 +875,6 @@ LANGUAGE sql STABLE AS $$
   WHERE a.ClientID = $1 AND NOT a.IsDeleted AND a.AccountID <> COALESCE($2, 0) AND (COALESCE($2, 0) = 0 OR a.ParentID <> $2)
   ORDER BY a.AccountNumber
 $$;
--- The account categories of the association (and those of every association).
-CREATE OR REPLACE FUNCTION LoadAccountCategories(ClientID integer)
-RETURNS TABLE (AcctCategoryID integer, ClientID integer, CategoryName varchar, DisplayOrder integer)
-LANGUAGE sql STABLE AS $$
-  SELECT c.AcctCategoryID, c.ClientID, c.CategoryName, c.DisplayOrder FROM AccountCategories c
-  WHERE (c.ClientID = $1 OR c.ClientID = 0) AND NOT c.IsDeleted ORDER BY c.DisplayOrder, c.CategoryName
-$$;
 -- How many accounts other than this one use a category; a category deleted (its accounts lose it).
 CREATE OR REPLACE FUNCTION GetAccountCategoryUseCount(AcctCategoryID integer, AccountID integer)
 RETURNS TABLE (Cnt integer) LANGUAGE sql STABLE AS $$
