@@ -559,3 +559,231 @@ LANGUAGE sql AS $$
   WHERE o.UnitAccountID = p_unitaccountid AND (COALESCE(p_tacctid, 0) = 0 OR o.TAcctID = p_tacctid) AND o.Amount < 0 AND o.OpenAmount < 0
   ORDER BY t.PostingDate, t.ARTransactionID;
 $$;
+
+-- ===================================================================== homeowner ACH and positive pay
+
+-- frmACHDefinitions: the ACH definitions of a homeowner account (ACHDefinition(row)).
+CREATE OR REPLACE FUNCTION LoadACHDefinitions(p_unitaccountid integer)
+RETURNS TABLE (ACHDefinitionID integer, UnitAccountID integer, Name varchar, ContactID integer, AccountType integer, RoutingNumber varchar, AccountNumber varchar,
+               IsActive boolean, BankName varchar, IsApiUser boolean, UserName varchar, CreatedBy integer)
+LANGUAGE sql AS $$
+  SELECT d.ACHDefinitionID, d.UnitAccountID, d.Name, d.ContactID, d.AccountType, d.RoutingNumber, d.AccountNumber, COALESCE(d.IsActive, true),
+         d.BankName, COALESCE(d.IsApiUser, false), d.UserName, d.CreatedBy
+  FROM ACHDefinitions d WHERE d.UnitAccountID = p_unitaccountid AND NOT COALESCE(d.IsDeleted, false) ORDER BY d.Name, d.ACHDefinitionID;
+$$;
+
+-- frmACHDefinitions (Delete): the definition and its payment plans leave the lists.
+CREATE OR REPLACE FUNCTION DeleteACHDefinition(p_achdefinitionid integer, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE ACHPaymentPlans SET IsDeleted = true, IsActive = false WHERE ACHDefinitionID = p_achdefinitionid;
+  UPDATE ACHDefinitions SET IsDeleted = true, IsActive = false, LastModified = LOCALTIMESTAMP, ModifiedBy = p_userid WHERE ACHDefinitionID = p_achdefinitionid;
+$$;
+
+-- frmRefund: how many active ACH definitions a homeowner account has.
+CREATE OR REPLACE FUNCTION UnitAccountACHCount(p_unitaccountid integer)
+RETURNS TABLE (ACHCount integer) LANGUAGE sql AS $$
+  SELECT count(*)::integer FROM ACHDefinitions d WHERE d.UnitAccountID = p_unitaccountid AND COALESCE(d.IsActive, true) AND NOT COALESCE(d.IsDeleted, false);
+$$;
+
+-- frmDXACHPaymentPlan: the transaction accounts a client's ACH payment plans may pay.
+CREATE OR REPLACE FUNCTION LoadClientACHTransactionAccounts(p_clientid integer)
+RETURNS TABLE (TAcctID integer, TAcctName varchar, ClientID integer)
+LANGUAGE sql AS $$
+  SELECT ta.TAcctID, ta.TAcctName, ta.ClientID FROM TransactionAccounts ta
+  WHERE (ta.ClientID = p_clientid OR ta.ClientID IS NULL OR ta.ClientID = 0) AND NOT COALESCE(ta.IsDeleted, false) ORDER BY ta.TAcctID;
+$$;
+
+-- 070 ClientCouponOutput: the homeowner accounts of a client on active ACH on a date (left off coupons).
+CREATE OR REPLACE FUNCTION LoadClientACHDefinitions(p_clientid integer, p_validdate timestamp)
+RETURNS TABLE (UnitAccountID integer, ACHDefinitionID integer, ACHPaymentPlanID integer, PostingCodeID integer, TAcctID integer)
+LANGUAGE sql AS $$
+  SELECT d.UnitAccountID, d.ACHDefinitionID, p.ACHPaymentPlanID, p.PostingCodeID, p.TAcctID
+  FROM ACHDefinitions d JOIN UnitAccounts ua ON ua.UnitAccountID = d.UnitAccountID
+  JOIN ACHPaymentPlans p ON p.ACHDefinitionID = d.ACHDefinitionID AND COALESCE(p.IsActive, true) AND NOT COALESCE(p.IsDeleted, false)
+  WHERE ua.ClientID = p_clientid AND COALESCE(d.IsActive, true) AND NOT COALESCE(d.IsDeleted, false)
+    AND (p_validdate IS NULL OR (COALESCE(p.StartDate, p_validdate) <= p_validdate AND COALESCE(p.EndDate, p_validdate) >= p_validdate))
+  ORDER BY d.UnitAccountID;
+$$;
+
+-- 070 ACHFileGeneration: a client's homeowner accounts with their open balance by transaction
+-- account and posting code up to the ACH date.
+CREATE OR REPLACE FUNCTION GetACHOpenBalancesByClient(p_clientid integer, p_enddate timestamp)
+RETURNS TABLE (ARTransactionID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer, PostingDate timestamp, Amount numeric(19,4), Balance numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT d.ARTransactionID, d.UnitAccountID, d.TAcctID, d.PostingCodeID, d.CostCenterID, d.PostingDate, d.Amount, d.Amount
+  FROM payments_open_debits(p_clientid, NULL) d WHERE p_enddate IS NULL OR d.PostingDate <= p_enddate
+  ORDER BY d.UnitAccountID, d.Precedence, d.PostingDate;
+$$;
+
+-- 070 ACHPostingProcess: the open balances of the charges an ACH batch pays (table input
+-- @ArTransactionIDs: the stand-in hands a table input over as an array of its IDs).
+CREATE OR REPLACE FUNCTION GetACHOpenBalancesForProcessByARTransactionIDs(p_ids integer[] DEFAULT NULL)
+RETURNS TABLE (ARTransactionID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, ChargePostingCodeID integer, CostCenterID integer,
+               PostingDate timestamp, Amount numeric(19,4), DebitGLAcctID integer, CreditGLAcctID integer)
+LANGUAGE sql AS $$
+  SELECT o.ARTransactionID, o.UnitAccountID, o.TAcctID, o.PostingCodeID, o.PostingCodeID, o.CostCenterID, o.PostingDate, o.OpenAmount, o.DebitGLAccountID, o.CreditGLAccountID
+  FROM payments_open_items() o WHERE o.Amount > 0 AND (p_ids IS NULL OR o.ARTransactionID = ANY (p_ids));
+$$;
+
+-- A batch's totals: ta/tc all payments, uta/utc those not yet committed.
+CREATE OR REPLACE FUNCTION payments_ach_batches(p_payment boolean)
+RETURNS TABLE (ACHBatchID integer, ACHBatchName varchar, ACHBatchDate timestamp, ACHReverseFileDate timestamp, ACHFileTime varchar, BankID integer, BankName varchar,
+               ta numeric(19,4), tc integer, uta numeric(19,4), utc integer)
+LANGUAGE sql AS $$
+  SELECT b.ACHBatchID, b.ACHBatchName, b.ACHBatchDate, b.ACHReverseFileDate, b.ACHFileTime, b.BankID, bk.Name,
+         COALESCE(sum(p.Amount), 0), count(p.ACHBatchPaymentID)::integer,
+         COALESCE(sum(p.Amount) FILTER (WHERE NOT p.Committed), 0), (count(p.ACHBatchPaymentID) FILTER (WHERE NOT p.Committed))::integer
+  FROM ACHBatch b LEFT JOIN Banks bk ON bk.BankID = b.BankID
+  LEFT JOIN ACHBatchPayments p ON p.ACHBatchID = b.ACHBatchID AND NOT p.IsDeleted
+  WHERE NOT b.IsDeleted AND NOT b.Committed AND NOT p_payment
+  GROUP BY b.ACHBatchID, bk.Name
+  UNION ALL
+  SELECT b.ACHBatchID, b.ACHBatchName, b.ACHBatchDate, b.ACHReverseFileDate, b.ACHFileTime, b.BankID, bk.Name,
+         COALESCE(sum(i.Amount), 0), count(i.ACHBatchItemID)::integer,
+         COALESCE(sum(i.Amount) FILTER (WHERE NOT i.Committed), 0), (count(i.ACHBatchItemID) FILTER (WHERE NOT i.Committed))::integer
+  FROM PaymentACHBatch b LEFT JOIN Banks bk ON bk.BankID = b.BankID
+  LEFT JOIN PaymentACHBatchItems i ON i.ACHBatchID = b.ACHBatchID AND NOT i.IsDeleted
+  WHERE NOT b.IsDeleted AND NOT b.Committed AND p_payment
+  GROUP BY b.ACHBatchID, bk.Name
+  ORDER BY 3, 1;
+$$;
+
+-- frmACHPendingBatches: homeowner ACH batches generated and not yet posted.
+CREATE OR REPLACE FUNCTION LoadPendingACHBatches()
+RETURNS TABLE (ACHBatchID integer, ACHBatchName varchar, ACHBatchDate timestamp, ACHReverseFileDate timestamp, ACHFileTime varchar, BankID integer, BankName varchar,
+               ta numeric(19,4), tc integer, uta numeric(19,4), utc integer)
+LANGUAGE sql AS $$ SELECT * FROM payments_ach_batches(false) $$;
+
+-- frmACHPendingBatches (outgoing): vendor payment ACH batches not yet committed.
+CREATE OR REPLACE FUNCTION LoadPendingACHPaymentBatches()
+RETURNS TABLE (ACHBatchID integer, ACHBatchName varchar, ACHBatchDate timestamp, ACHReverseFileDate timestamp, ACHFileTime varchar, BankID integer, BankName varchar,
+               ta numeric(19,4), tc integer, uta numeric(19,4), utc integer)
+LANGUAGE sql AS $$ SELECT * FROM payments_ach_batches(true) $$;
+
+-- frmACHPendingBatches / ACHPostingProcess: the payments of a homeowner ACH batch.
+CREATE OR REPLACE FUNCTION LoadACHBatchItems(p_achbatchid integer)
+RETURNS TABLE (ACHBatchPaymentID integer, ACHBatchID integer, ACHBatchDate timestamp, BankName varchar, ClientID integer, ClientName varchar, UnitAccountID integer,
+               AccountNumber varchar, GroupID integer, ARTransactionID integer, AccountingBasis integer, PostingCodeID integer, ChargePostingCodeID integer,
+               TacctID integer, CostCenterID integer, PostingDate timestamp, Amount numeric(19,4), Description varchar, DebitGLAcctID integer, CreditGLAcctID integer,
+               ACHPaymentPlanID integer, ACHDefinitionID integer, Committed boolean, TotalAP numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT p.ACHBatchPaymentID, p.ACHBatchID, b.ACHBatchDate, bk.Name, p.ClientID, c.ClientName, p.UnitAccountID, ua.AccountNumber, ua.GroupID, p.ARTransactionID,
+         p.AccountingBasis, p.PostingCodeID, t.PostingCodeID, p.TAcctID, p.CostCenterID, p.PostingDate, p.Amount, p.Description, pc.DebitGLAcctID, pc.CreditGLAcctID,
+         p.ACHPaymentPlanID, p.ACHDefinitionID, p.Committed,
+         (SELECT COALESCE(sum(a.Amount), 0) FROM AppliedPayments a WHERE a.ARTransChargeID = p.ARTransactionID AND NOT COALESCE(a.IsDeleted, false))
+  FROM ACHBatchPayments p JOIN ACHBatch b ON b.ACHBatchID = p.ACHBatchID LEFT JOIN Banks bk ON bk.BankID = b.BankID
+  LEFT JOIN Clients c ON c.ClientID = p.ClientID LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = p.UnitAccountID
+  LEFT JOIN PostingCodes pc ON pc.PostingCodeID = p.PostingCodeID LEFT JOIN ARTransactions t ON t.ARTransactionID = p.ARTransactionID
+  WHERE p.ACHBatchID = p_achbatchid AND NOT p.IsDeleted
+  ORDER BY c.ClientName, ua.AccountNumber, p.ACHBatchPaymentID;
+$$;
+
+-- frmACHPendingBatches (Clear): the batch and its payments are dropped, none was posted.
+CREATE OR REPLACE FUNCTION ClearACHBatch(p_achbatchid integer, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE ACHBatchPayments SET IsDeleted = true WHERE ACHBatchID = p_achbatchid AND NOT Committed;
+  UPDATE ACHBatch SET IsDeleted = true WHERE ACHBatchID = p_achbatchid;
+$$;
+
+-- 070 ACHPostingProcess: the posted batch is committed.
+CREATE OR REPLACE FUNCTION CommitACHBatch(p_achbatchid integer, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE ACHBatchPayments SET Committed = true WHERE ACHBatchID = p_achbatchid AND NOT IsDeleted;
+  UPDATE ACHBatch SET Committed = true WHERE ACHBatchID = p_achbatchid;
+$$;
+
+-- frmACHPendingBatches (after posting): how many items of the batch were not posted (0 homeowner, 1 vendor batch).
+CREATE OR REPLACE FUNCTION CheckACHBatchPost(p_achbatchid integer, p_batchtype integer)
+RETURNS TABLE (NotPosted integer) LANGUAGE sql AS $$
+  SELECT CASE WHEN p_batchtype = 1
+              THEN (SELECT count(*) FROM PaymentACHBatchItems i WHERE i.ACHBatchID = p_achbatchid AND NOT i.IsDeleted AND NOT i.Committed)
+              ELSE (SELECT count(*) FROM ACHBatchPayments p WHERE p.ACHBatchID = p_achbatchid AND NOT p.IsDeleted AND NOT p.Committed) END::integer;
+$$;
+
+-- 070 ACHFileGeneration: a bank's NACHA header overrides (NonStandardACHSetting(row)).
+CREATE OR REPLACE FUNCTION LoadNonStandardACHSettings(p_bankid integer)
+RETURNS SETOF NonStandardACHSettings LANGUAGE sql AS $$
+  SELECT * FROM NonStandardACHSettings WHERE BankID = p_bankid ORDER BY ID;
+$$;
+
+-- Telmevia frmMain (one-time ACH): the clients on a bank's accounts with homeowners on ACH.
+CREATE OR REPLACE FUNCTION GetOneTimeACHClientsPerBank(p_bankid integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, BankID integer, Active text, ACHCount integer)
+LANGUAGE sql AS $$
+  SELECT c.ClientID, c.ClientName, p_bankid, b.ACHClientsActive,
+         (SELECT count(*) FROM ACHDefinitions d JOIN UnitAccounts ua ON ua.UnitAccountID = d.UnitAccountID
+          WHERE ua.ClientID = c.ClientID AND COALESCE(d.IsActive, true) AND NOT COALESCE(d.IsDeleted, false))::integer
+  FROM Clients c LEFT JOIN Banks b ON b.BankID = p_bankid
+  WHERE EXISTS (SELECT 1 FROM Accounts a WHERE a.ClientID = c.ClientID AND a.BankID = p_bankid) AND NOT c.IsDeleted
+  ORDER BY c.ClientName;
+$$;
+
+-- Positive pay: the checks of a bank's accounts written (or voided) since a date and not yet sent.
+CREATE OR REPLACE FUNCTION LoadPaymentsForPositivePayOutput(p_bankid integer, p_startdate timestamp)
+RETURNS TABLE (PaymentID integer, PaymentType integer, PaymentGLAccountID integer, CheckNumber varchar, Amount numeric(19,4), PaymentDate timestamp, CheckDate timestamp,
+               PayeeName varchar, Voided boolean, BankAccountNumber varchar, BranchIdentifier varchar)
+LANGUAGE sql AS $$
+  SELECT p.PaymentID, p.PaymentType, p.PaymentGLAccountID, p.CheckNumber, p.Amount, p.PaymentDate, p.PaymentDate, p.PayeeName, COALESCE(p.Voided, false),
+         a.BankAccountNumber, b.BranchIdentifier
+  FROM Payments p JOIN Accounts a ON a.AccountID = p.PaymentGLAccountID LEFT JOIN Banks b ON b.BankID = a.BankID
+  WHERE a.BankID = p_bankid AND p.PaymentDate >= p_startdate AND NOT COALESCE(p.IsDeleted, false)
+    AND NOT EXISTS (SELECT 1 FROM PosPayItems i JOIN PosPayFiles f ON f.PosPayFileID = i.PosPayFileID AND NOT f.IsDeleted WHERE i.PaymentID = p.PaymentID)
+  ORDER BY p.PaymentDate, p.CheckNumber;
+$$;
+
+-- Positive pay: a new file of a bank; output NewID.
+CREATE OR REPLACE FUNCTION CreatePosPayFile(p_bankid integer, p_rundate timestamp, p_startdate timestamp, p_userid integer)
+RETURNS TABLE (NewID integer) LANGUAGE sql AS $$
+  INSERT INTO PosPayFiles (BankID, RunDate, StartDate, CreatedBy) VALUES (p_bankid, p_rundate, p_startdate, p_userid) RETURNING PosPayFileID;
+$$;
+
+-- Positive pay: a payment written to a file.
+CREATE OR REPLACE FUNCTION SavePosPayItem(p_paymentid integer, p_pospayfileid integer)
+RETURNS void LANGUAGE sql AS $$
+  INSERT INTO PosPayItems (PosPayFileID, PaymentID) VALUES (p_pospayfileid, p_paymentid);
+$$;
+
+-- Positive pay / frmPosPayBatches: a file rolled back, its payments free for the next file.
+CREATE OR REPLACE FUNCTION ClearPositivePayFile(p_pospayfileid integer, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  DELETE FROM PosPayItems WHERE PosPayFileID = p_pospayfileid;
+  UPDATE PosPayFiles SET IsDeleted = true WHERE PosPayFileID = p_pospayfileid;
+$$;
+
+CREATE OR REPLACE FUNCTION GetPositivePayFileConfigByOutputType(p_outputtype integer)
+RETURNS SETOF PositivePayFileConfigs LANGUAGE sql AS $$
+  SELECT * FROM PositivePayFileConfigs WHERE OutputType = p_outputtype;
+$$;
+
+CREATE OR REPLACE FUNCTION GetPositivePayFileColumnsByOutputType(p_outputtype integer)
+RETURNS TABLE (ColumnID integer, "position" integer, ColumnName varchar, DisplayName varchar, ValueMaxLength integer, PadCharacter varchar, PadLeftRight integer,
+               FormatString varchar, ReplacementValueCount integer)
+LANGUAGE sql AS $$
+  SELECT c.ColumnID, c.Position, c.ColumnName, c.DisplayName, c.ValueMaxLength, c.PadCharacter, c.PadLeftRight, c.FormatString,
+         (SELECT count(*) FROM PositivePayFileColumnValueReplacements r WHERE r.ColumnID = c.ColumnID)::integer
+  FROM PositivePayFileColumns c WHERE c.OutputType = p_outputtype ORDER BY c.Position;
+$$;
+
+CREATE OR REPLACE FUNCTION GetPositivePayFileConfigColumnValueReplacements(p_columnid integer)
+RETURNS TABLE (TextToFind varchar, TextToReplace varchar) LANGUAGE sql AS $$
+  SELECT r.TextToFind, r.TextToReplace FROM PositivePayFileColumnValueReplacements r WHERE r.ColumnID = p_columnid ORDER BY r.ReplacementID;
+$$;
+
+-- Scheduled positive pay (QUAVENO): checks written or voided since the last run that the bank has not been sent.
+CREATE OR REPLACE FUNCTION SCHED_QUAVENOPositivePay(p_lastrundate timestamp)
+RETURNS TABLE (PaymentID integer, PaymentType integer, PaymentGLAccountID integer, CheckNumber varchar, Amount numeric(19,4), PaymentDate timestamp, Voided boolean, PayeeName varchar)
+LANGUAGE sql AS $$
+  SELECT p.PaymentID, p.PaymentType, p.PaymentGLAccountID, p.CheckNumber, p.Amount, p.PaymentDate, COALESCE(p.Voided, false), p.PayeeName
+  FROM Payments p
+  WHERE NOT COALESCE(p.IsDeleted, false) AND p.DateCreated >= COALESCE(p_lastrundate, '-infinity')
+    AND ((NOT COALESCE(p.Voided, false) AND NOT COALESCE(p.PosPaySent, false)) OR (COALESCE(p.Voided, false) AND NOT COALESCE(p.PosPayVoidSent, false)))
+  ORDER BY p.PaymentID;
+$$;
+
+-- The payment was sent to the bank's positive pay (as issued, or as void).
+CREATE OR REPLACE FUNCTION SetQUAVENOPosPay(p_paymentid integer, p_voided boolean DEFAULT false)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE Payments SET PosPaySent = true, PosPayVoidSent = PosPayVoidSent OR COALESCE(p_voided, false) WHERE PaymentID = p_paymentid;
+$$;
+CREATE OR REPLACE FUNCTION SetQUAVENOPosPay(p_paymentid integer, p_voided integer)
+RETURNS void LANGUAGE sql AS $$ SELECT SetQUAVENOPosPay(p_paymentid, p_voided <> 0) $$;

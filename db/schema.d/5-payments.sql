@@ -237,3 +237,59 @@ CREATE TABLE IF NOT EXISTS EmailAddresses (
   Email varchar(255),
   IsDeleted boolean NOT NULL DEFAULT false
 );
+
+-- Positive pay files sent to a bank and the payments on each (PositivePayFileGeneration).
+CREATE TABLE IF NOT EXISTS PosPayFiles (
+  PosPayFileID serial PRIMARY KEY,
+  BankID integer,
+  RunDate timestamp,
+  StartDate timestamp,
+  CreatedBy integer,
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+CREATE TABLE IF NOT EXISTS PosPayItems (
+  PosPayItemID serial PRIMARY KEY,
+  PosPayFileID integer,
+  PaymentID integer
+);
+
+-- Layouts of positive pay files by output type, their columns and value replacements.
+CREATE TABLE IF NOT EXISTS PositivePayFileConfigs (
+  OutputType integer PRIMARY KEY,
+  IncludeHeaders boolean NOT NULL DEFAULT false,
+  DoubleQuoteAllValues boolean NOT NULL DEFAULT false,
+  VoidText varchar(50),
+  FileExtension varchar(10),
+  OutputFormat integer NOT NULL DEFAULT 0,
+  EndOfLineChars varchar(10)
+);
+
+CREATE TABLE IF NOT EXISTS PositivePayFileColumns (
+  ColumnID serial PRIMARY KEY,
+  OutputType integer,
+  Position integer,
+  ColumnName varchar(100),
+  DisplayName varchar(100),
+  ValueMaxLength integer NOT NULL DEFAULT 0,
+  PadCharacter varchar(1),
+  PadLeftRight integer,
+  FormatString varchar(50)
+);
+
+CREATE TABLE IF NOT EXISTS PositivePayFileColumnValueReplacements (
+  ReplacementID serial PRIMARY KEY,
+  ColumnID integer,
+  TextToFind varchar(100),
+  TextToReplace varchar(100)
+);
+
+-- A bank's overrides of NACHA header fields (NonStandardACHSetting).
+CREATE TABLE IF NOT EXISTS NonStandardACHSettings (
+  ID serial PRIMARY KEY,
+  BankID integer,
+  RecordType integer,
+  SettingTypeID integer,
+  OverrideValue varchar(100)
+);
