@@ -787,3 +787,535 @@ RETURNS void LANGUAGE sql AS $$
 $$;
 CREATE OR REPLACE FUNCTION SetQUAVENOPosPay(p_paymentid integer, p_voided integer)
 RETURNS void LANGUAGE sql AS $$ SELECT SetQUAVENOPosPay(p_paymentid, p_voided <> 0) $$;
+
+-- ===================================================================== delinquency
+
+-- Owner name, address and sort keys of a homeowner account, as the delinquency lists show them.
+CREATE OR REPLACE FUNCTION payments_delinquency_rows()
+RETURNS TABLE (DelinquencyID integer, ClientID integer, ClientName varchar, GroupID integer, UnitID integer, UnitAccountID integer, AccountNumber varchar,
+               Owner varchar, Address varchar, ProcessID integer, ProcessName varchar, StageID integer, StageName varchar, StageCode varchar, TAcctID integer,
+               DelinquencyDate timestamp, AsOfDate timestamp, NextActionDate timestamp, Closed integer, DateClosed timestamp, VendorID integer,
+               ManualProcessOnly boolean, ManualReasonID integer, ManualProcessReason varchar, IsDeleted boolean, IsCurrent boolean, CurrentBal numeric(19,4),
+               LastPaymentDate timestamp, LastPaymentAmount numeric(19,4), LotNumberSort integer, UnitNumberSort varchar, AddressSort varchar, DivisionID integer)
+LANGUAGE sql AS $$
+  SELECT d.DelinquencyID, d.ClientID, c.ClientName, d.GroupID, COALESCE(d.UnitID, ua.UnitID), d.UnitAccountID, ua.AccountNumber,
+         payments_owner_name(d.UnitAccountID), u.Address1, d.ProcessID, p.ProcessName, d.StageID, s.StageName, s.StageCode, d.TAcctID,
+         d.DelinquencyDate, d.AsOfDate, d.NextActionDate, COALESCE(d.Closed, 0), d.DateClosed, d.VendorID,
+         COALESCE(d.ManualProcessOnly, false), d.ManualReasonID, r.ReasonText, COALESCE(d.IsDeleted, false), COALESCE(ua.IsCurrent, true),
+         COALESCE((SELECT sum(t.Amount) FROM ARTransactions t WHERE t.UnitAccountID = d.UnitAccountID AND NOT COALESCE(t.IsDeleted, false)
+                     AND (d.TAcctID IS NULL OR d.TAcctID = 0 OR t.TAcctID = d.TAcctID)), 0),
+         lp.PostingDate, -lp.Amount, u.LotNumber, u.UnitNumber, u.Address1, c.DivisionID
+  FROM Delinquencies d JOIN Clients c ON c.ClientID = d.ClientID
+  LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = d.UnitAccountID LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  LEFT JOIN DelinquencyProcesses p ON p.ProcessID = d.ProcessID LEFT JOIN DelinquencyStages s ON s.StageID = d.StageID
+  LEFT JOIN ManualProcessReasons r ON r.ID = d.ManualReasonID
+  LEFT JOIN LATERAL (SELECT t.PostingDate, t.Amount FROM ARTransactions t WHERE t.UnitAccountID = d.UnitAccountID AND t.Amount < 0
+                     AND NOT COALESCE(t.IsDeleted, false) AND NOT COALESCE(t.Reversed, false) ORDER BY t.PostingDate DESC, t.ARTransactionID DESC LIMIT 1) lp ON true;
+$$;
+
+-- frmDelinquency / frmDelinquencyViewer: one delinquency (Delinquency.Delinquency(row)).
+CREATE OR REPLACE FUNCTION LoadDelinquency(p_delinquencyid integer, p_clientid integer)
+RETURNS TABLE (DelinquencyID integer, ClientID integer, GroupID integer, UnitID integer, UnitAccountID integer, ProcessID integer, ProcessName varchar,
+               StageID integer, TAcctID integer, DelinquencyDate timestamp, AsOfDate timestamp, NextActionDate timestamp, Closed integer, VendorID integer,
+               ManualProcessOnly boolean, ManualReasonID integer, ManualProcessReason integer, IsDeleted boolean)
+LANGUAGE sql AS $$
+  SELECT r.DelinquencyID, r.ClientID, r.GroupID, r.UnitID, r.UnitAccountID, r.ProcessID, r.ProcessName, r.StageID, r.TAcctID, r.DelinquencyDate, r.AsOfDate,
+         r.NextActionDate, r.Closed, r.VendorID, r.ManualProcessOnly, r.ManualReasonID, r.ManualReasonID, r.IsDeleted
+  FROM payments_delinquency_rows() r WHERE r.DelinquencyID = p_delinquencyid;
+$$;
+
+-- Delinquency.Save: inserts (DelinquencyID 0) or updates a delinquency; output NewID.
+CREATE OR REPLACE FUNCTION SaveDelinquency(p_delinquencyid integer, p_clientid integer, p_groupid integer, p_unitid integer, p_unitaccountid integer,
+  p_artransactionid integer, p_processid integer, p_delinquencydate timestamp, p_description text, p_feeamount numeric, p_manualprocessonly boolean,
+  p_manualprocessreason integer, p_vendorid integer, p_closed integer, p_asofdate timestamp, p_batchid integer, p_isdeleted integer, p_userid integer)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE id integer := p_delinquencyid;
+BEGIN
+  IF COALESCE(id, 0) = 0 THEN
+    INSERT INTO Delinquencies (ClientID, GroupID, UnitID, UnitAccountID, ProcessID, StageID, TAcctID, DelinquencyDate, Description, FeeAmount, ManualProcessOnly,
+                               ManualReasonID, VendorID, Closed, AsOfDate, BatchID, IsDeleted, CreatedBy)
+    VALUES (p_clientid, p_groupid, p_unitid, p_unitaccountid, p_processid,
+            (SELECT s.StageID FROM DelinquencyStages s WHERE s.ProcessID = p_processid AND NOT COALESCE(s.IsDeleted, false) ORDER BY s.DisplayOrder, s.StageID LIMIT 1),
+            (SELECT t.TAcctID FROM ARTransactions t WHERE t.ARTransactionID = p_artransactionid),
+            p_delinquencydate, p_description, p_feeamount, COALESCE(p_manualprocessonly, false), NULLIF(p_manualprocessreason, 0), NULLIF(p_vendorid, 0),
+            COALESCE(p_closed, 0), p_asofdate, NULLIF(p_batchid, 0), COALESCE(p_isdeleted, 0) <> 0, p_userid)
+    RETURNING DelinquencyID INTO id;
+    UPDATE ARTransactions SET DelinquencyID = id WHERE ARTransactionID = p_artransactionid AND COALESCE(p_artransactionid, 0) <> 0;
+  ELSE
+    UPDATE Delinquencies SET ClientID = p_clientid, GroupID = p_groupid, UnitID = p_unitid, UnitAccountID = p_unitaccountid, ProcessID = p_processid,
+           DelinquencyDate = p_delinquencydate, Description = p_description, FeeAmount = p_feeamount, ManualProcessOnly = COALESCE(p_manualprocessonly, false),
+           ManualReasonID = NULLIF(p_manualprocessreason, 0), VendorID = NULLIF(p_vendorid, 0), Closed = COALESCE(p_closed, 0),
+           DateClosed = CASE WHEN COALESCE(p_closed, 0) <> 0 THEN COALESCE(DateClosed, LOCALTIMESTAMP) END,
+           AsOfDate = p_asofdate, IsDeleted = COALESCE(p_isdeleted, 0) <> 0, LastModified = LOCALTIMESTAMP, ModifiedBy = p_userid
+    WHERE DelinquencyID = id;
+  END IF;
+  RETURN QUERY SELECT id;
+END $$;
+
+-- frmDelinquencyViewer: the delinquencies the viewer's filters select (a homeowner account, a
+-- group, a client or a division; open and/or closed; a process, stages, a vendor, dates).
+CREATE OR REPLACE FUNCTION LoadDelinquencies(p_unitaccountid integer, p_groupid integer, p_clientid integer, p_divisionid integer, p_statusopen boolean,
+  p_statusclosed boolean, p_processid integer, p_stageids varchar, p_vendorid integer, p_usedates boolean, p_datestart timestamp, p_dateend timestamp,
+  p_userid integer, p_showinactiveclients boolean)
+RETURNS TABLE (DelinquencyID integer, ClientID integer, "Client" varchar, GroupID integer, UnitID integer, UnitAccountID integer, "Account Number" varchar,
+               "Owner" varchar, "Address" varchar, ProcessID integer, "Process" varchar, StageID integer, "Stage" varchar, tacctid integer,
+               "Delinquency Date" timestamp, "Next Action Date" timestamp, "Closed" boolean, VendorID integer, ManualReasonID integer, IsDeleted boolean,
+               "Current Balance" numeric(19,4), "Last Payment Date" timestamp, "Last Payment Amount" numeric(19,4),
+               LotNumberSort integer, UnitNumberSort varchar, AddressSort varchar)
+LANGUAGE sql AS $$
+  SELECT r.DelinquencyID, r.ClientID, r.ClientName, r.GroupID, r.UnitID, r.UnitAccountID, r.AccountNumber, r.Owner, r.Address, r.ProcessID, r.ProcessName,
+         r.StageID, r.StageName, r.TAcctID, r.DelinquencyDate, r.NextActionDate, r.Closed <> 0, r.VendorID, r.ManualReasonID, r.IsDeleted,
+         r.CurrentBal, r.LastPaymentDate, r.LastPaymentAmount, r.LotNumberSort, r.UnitNumberSort, r.AddressSort
+  FROM payments_delinquency_rows() r
+  WHERE NOT r.IsDeleted
+    AND (COALESCE(p_unitaccountid, 0) = 0 OR r.UnitAccountID = p_unitaccountid)
+    AND (COALESCE(p_groupid, 0) = 0 OR r.GroupID = p_groupid)
+    AND (COALESCE(p_clientid, 0) = 0 OR r.ClientID = p_clientid)
+    AND (COALESCE(p_divisionid, 0) = 0 OR r.DivisionID = p_divisionid)
+    AND ((COALESCE(p_statusopen, false) AND r.Closed = 0) OR (COALESCE(p_statusclosed, false) AND r.Closed <> 0))
+    AND (COALESCE(p_processid, 0) = 0 OR r.ProcessID = p_processid)
+    AND (COALESCE(p_stageids, '') = '' OR r.StageID::text = ANY (string_to_array(replace(p_stageids, ' ', ''), ',')))
+    AND (COALESCE(p_vendorid, 0) = 0 OR r.VendorID = p_vendorid)
+    AND (NOT COALESCE(p_usedates, false) OR r.DelinquencyDate BETWEEN p_datestart AND p_dateend)
+  ORDER BY r.ClientName, r.AccountNumber, r.DelinquencyDate;
+$$;
+
+-- frmDelinquencyViewer: one row again after a change (same columns as LoadDelinquencies).
+CREATE OR REPLACE FUNCTION ReLoadDelinquency(p_delinquencyid integer)
+RETURNS TABLE (DelinquencyID integer, ClientID integer, "Client" varchar, GroupID integer, UnitID integer, UnitAccountID integer, "Account Number" varchar,
+               "Owner" varchar, "Address" varchar, ProcessID integer, "Process" varchar, StageID integer, "Stage" varchar, tacctid integer,
+               "Delinquency Date" timestamp, "Next Action Date" timestamp, "Closed" boolean, VendorID integer, ManualReasonID integer, IsDeleted boolean,
+               "Current Balance" numeric(19,4), "Last Payment Date" timestamp, "Last Payment Amount" numeric(19,4),
+               LotNumberSort integer, UnitNumberSort varchar, AddressSort varchar)
+LANGUAGE sql AS $$
+  SELECT * FROM LoadDelinquencies(NULL, NULL, (SELECT d.ClientID FROM Delinquencies d WHERE d.DelinquencyID = p_delinquencyid), NULL, true, true,
+                                  NULL, NULL, NULL, false, NULL, NULL, NULL, true) l
+  WHERE l.DelinquencyID = p_delinquencyid;
+$$;
+
+-- frmDelinquencyViewer: a homeowner account's summary row of a process (its latest delinquency).
+CREATE OR REPLACE FUNCTION ReLoadDelinquencySummary(p_unitaccountid integer, p_processid integer)
+RETURNS TABLE (DelinquencyID integer, ClientID integer, "Client" varchar, GroupID integer, UnitID integer, UnitAccountID integer, "Account Number" varchar,
+               "Owner" varchar, "Address" varchar, ProcessID integer, "Process" varchar, StageID integer, "Stage" varchar, tacctid integer,
+               "Delinquency Date" timestamp, "Next Action Date" timestamp, "Closed" boolean, VendorID integer, ManualReasonID integer, IsDeleted boolean,
+               "Current Balance" numeric(19,4), "Last Payment Date" timestamp, "Last Payment Amount" numeric(19,4),
+               LotNumberSort integer, UnitNumberSort varchar, AddressSort varchar)
+LANGUAGE sql AS $$
+  SELECT * FROM LoadDelinquencies(p_unitaccountid, NULL, NULL, NULL, true, true, p_processid, NULL, NULL, false, NULL, NULL, NULL, true) l
+  ORDER BY l."Delinquency Date" DESC, l.DelinquencyID DESC LIMIT 1;
+$$;
+
+-- frmDelinquencyList: the delinquencies of a homeowner account to pick from.
+CREATE OR REPLACE FUNCTION LoadDelinquenciesUnitAccount(p_unitid integer, p_unitaccountid integer)
+RETURNS TABLE (DelinquencyID integer, ProcessName varchar, StageName varchar, DelinquencyDate timestamp, Closed integer, UnitAccountID integer, ClientID integer)
+LANGUAGE sql AS $$
+  SELECT r.DelinquencyID, r.ProcessName, r.StageName, r.DelinquencyDate, r.Closed, r.UnitAccountID, r.ClientID FROM payments_delinquency_rows() r
+  WHERE r.UnitAccountID = p_unitaccountid AND NOT r.IsDeleted ORDER BY r.DelinquencyDate DESC;
+$$;
+
+-- Delinquency.Actions: the actions taken on a delinquency (DelinquencyAction(row)).
+CREATE OR REPLACE FUNCTION LoadDelinquencyActions(p_delinquencyid integer)
+RETURNS SETOF DelinquencyActions LANGUAGE sql AS $$
+  SELECT * FROM DelinquencyActions WHERE DelinquencyID = p_delinquencyid AND NOT COALESCE(IsDeleted, false) ORDER BY ActionDate, DelinquencyActionID;
+$$;
+
+-- Delinquency.Charges / frmDelinquency: the charges of a delinquency with what is still owed.
+CREATE OR REPLACE FUNCTION GetDelinquencyItemCharges(p_delinquencyid integer)
+RETURNS TABLE (ARTransactionID integer, PostingDate timestamp, PostingCode varchar, Description varchar, Amount numeric(19,4), Balance numeric(19,4),
+               Selected boolean, CostCenterID integer, TAcctID integer)
+LANGUAGE sql AS $$
+  SELECT o.ARTransactionID, o.PostingDate, pc.PostingCode, o.Description, o.Amount, o.OpenAmount, true, o.CostCenterID, o.TAcctID
+  FROM payments_open_items() o LEFT JOIN PostingCodes pc ON pc.PostingCodeID = o.PostingCodeID
+  JOIN ARTransactions t ON t.ARTransactionID = o.ARTransactionID
+  WHERE t.DelinquencyID = p_delinquencyid ORDER BY o.PostingDate, o.ARTransactionID;
+$$;
+
+-- ExistingDelinquencyUnitItem: the AR transactions of an existing delinquency.
+CREATE OR REPLACE FUNCTION LoadARTransactionsForExistingDelinquency(p_delinquencyid integer)
+RETURNS TABLE (ARTransactionID integer, PostingDate timestamp, PostingCodeID integer, Description varchar, Amount numeric(19,4), CostCenterID integer, TAcctID integer)
+LANGUAGE sql AS $$
+  SELECT t.ARTransactionID, t.PostingDate, t.PostingCodeID, t.Description, t.Amount, t.CCID, t.TAcctID FROM ARTransactions t
+  WHERE t.DelinquencyID = p_delinquencyid AND NOT COALESCE(t.IsDeleted, false) ORDER BY t.PostingDate, t.ARTransactionID;
+$$;
+
+-- Delinquency summaries (FrmGroupedDelinquency): charges of the delinquencies a where-clause on
+-- d (Delinquencies) and t (ARTransactions) names, built by the form from delinquency IDs.
+CREATE OR REPLACE FUNCTION LoadDelinquencySummaryChargesMultiple(p_where text)
+RETURNS TABLE ("Posting Date" timestamp, "Posting Code" varchar, "Description" varchar, "Amount" numeric(19,4), "Balance" numeric(19,4), ARTransactionID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  RETURN QUERY EXECUTE 'SELECT t.PostingDate, pc.PostingCode, t.Description, t.Amount, o.OpenAmount, t.ARTransactionID
+     FROM ARTransactions t JOIN Delinquencies d ON d.DelinquencyID = t.DelinquencyID JOIN payments_open_items() o ON o.ARTransactionID = t.ARTransactionID
+     LEFT JOIN PostingCodes pc ON pc.PostingCodeID = t.PostingCodeID WHERE ' || COALESCE(NULLIF(p_where, ''), 'true') || ' ORDER BY t.PostingDate, t.ARTransactionID';
+END $$;
+
+CREATE OR REPLACE FUNCTION LoadDelinquencySummaryNotes(p_where text)
+RETURNS TABLE (NoteID integer, "Note" text, "Date" timestamp, DelinquencyID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  RETURN QUERY EXECUTE 'SELECT a.DelinquencyActionID, a.Action, a.ActionDate, d.DelinquencyID FROM DelinquencyActions a
+     JOIN Delinquencies d ON d.DelinquencyID = a.DelinquencyID WHERE NOT COALESCE(a.IsDeleted, false) AND (' || COALESCE(NULLIF(p_where, ''), 'true') || ') ORDER BY a.ActionDate';
+END $$;
+
+CREATE OR REPLACE FUNCTION LoadDelinquencySummaryDocuments(p_delinquencies text)
+RETURNS TABLE (PDocID integer, "Document" varchar, "Date" timestamp, DelinquencyID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  RETURN QUERY EXECUTE 'SELECT a.DelinquencyActionID, COALESCE(a.Action, '''')::varchar, a.ActionDate, d.DelinquencyID FROM DelinquencyActions a
+     JOIN Delinquencies d ON d.DelinquencyID = a.DelinquencyID WHERE a.TemplateID IS NOT NULL AND NOT COALESCE(a.IsDeleted, false) AND d.DelinquencyID IN '
+     || COALESCE(NULLIF(p_delinquencies, ''), '(NULL)') || ' ORDER BY a.ActionDate';
+END $$;
+
+-- Delinquency processes and stages.
+CREATE OR REPLACE FUNCTION LoadAllClientDelinquencyProcessess()
+RETURNS SETOF DelinquencyProcesses LANGUAGE sql AS $$
+  SELECT * FROM DelinquencyProcesses WHERE NOT IsDeleted ORDER BY ProcessOrder, ProcessName;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadClientDelinquencyProcessess(p_clientid integer)
+RETURNS TABLE (ProcessID integer, ProcessName varchar, ProcessType integer, ProcessOrder integer, SingleStepProcess boolean, CombineFees boolean,
+               GroupTransactions boolean, DaysToStartProcess integer, MinimumBalance numeric(19,4), MaximumBalance numeric(19,4), ClientID integer, Excluded boolean)
+LANGUAGE sql AS $$
+  SELECT p.ProcessID, p.ProcessName, p.ProcessType, p.ProcessOrder, p.SingleStepProcess, p.CombineFees, p.GroupTransactions, p.DaysToStartProcess,
+         p.MinimumBalance, p.MaximumBalance, p_clientid, false
+  FROM DelinquencyProcesses p
+  WHERE NOT p.IsDeleted AND EXISTS (SELECT 1 FROM LinkClientPCtoDelinquencyProcess l WHERE l.DelinquencyProcessID = p.ProcessID AND l.ClientID = p_clientid)
+  ORDER BY p.ProcessOrder, p.ProcessName;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadAllDelinquencyStages()
+RETURNS SETOF DelinquencyStages LANGUAGE sql AS $$
+  SELECT * FROM DelinquencyStages WHERE NOT COALESCE(IsDeleted, false) ORDER BY ProcessID, DisplayOrder, StageID;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadDelinquencyStage(p_stageid integer)
+RETURNS SETOF DelinquencyStages LANGUAGE sql AS $$
+  SELECT * FROM DelinquencyStages WHERE StageID = p_stageid;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadAllClientDelinquencyOverrides()
+RETURNS SETOF DelinquencyOverrides LANGUAGE sql AS $$
+  SELECT * FROM DelinquencyOverrides WHERE NOT COALESCE(IsDeleted, false) ORDER BY ClientID, ProcessID, StageID;
+$$;
+
+-- frmConfigDelinquencyStageOrder: a stage's place in its process.
+CREATE OR REPLACE FUNCTION UpdateStageDisplayOrder(p_stageid integer, p_displayorder integer, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE DelinquencyStages SET DisplayOrder = p_displayorder, LastModified = LOCALTIMESTAMP, ModifiedBy = p_userid WHERE StageID = p_stageid;
+$$;
+
+-- frmManualDelinquencyOptions: whether a stage is handled by hand for a client (its override first).
+CREATE OR REPLACE FUNCTION LoadDelinquencyStageManualStatus(p_stageid integer, p_clientid integer)
+RETURNS TABLE (ManualStage integer) LANGUAGE sql AS $$
+  SELECT CASE WHEN COALESCE((SELECT o.ManualStage FROM DelinquencyOverrides o WHERE o.StageID = p_stageid AND o.ClientID = p_clientid AND NOT COALESCE(o.IsDeleted, false) LIMIT 1),
+                            (SELECT s.ManualStage FROM DelinquencyStages s WHERE s.StageID = p_stageid), false) THEN 1 ELSE 0 END;
+$$;
+
+-- frmConfigDelinquencyStageOverride: a client's fee overrides of a stage.
+CREATE OR REPLACE FUNCTION LoadDelinquencyStageFeeOverrides(p_stageid integer, p_clientid integer)
+RETURNS TABLE (OverrideID integer, ClientID integer, FeeID integer, FeeTypeID integer, FeeTypeName varchar, ProcessID integer, StageID integer, Description varchar,
+               Amount numeric(19,4), OriginalAmount numeric(19,4), Percentage numeric(19,4), PercentageAmount numeric(19,4), Included boolean)
+LANGUAGE sql AS $$
+  SELECT o.OverrideID, o.ClientID, o.FeeID, o.FeeTypeID, ft.FeeTypeName, o.ProcessID, o.StageID, o.Description, o.Amount, o.Amount, o.Percentage, o.Amount, o.Included
+  FROM DelinquencyStageFeeOverrides o LEFT JOIN DelinquencyFeeTypes ft ON ft.FeeTypeID = o.FeeTypeID
+  WHERE o.StageID = p_stageid AND o.ClientID = p_clientid AND NOT o.IsDeleted ORDER BY o.OverrideID;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadAllDelinquencyStageFeeOverrides()
+RETURNS TABLE (OverrideID integer, ClientID integer, FeeID integer, FeeTypeID integer, FeeTypeName varchar, ProcessID integer, StageID integer, Description varchar,
+               Amount numeric(19,4), OriginalAmount numeric(19,4), Percentage numeric(19,4), PercentageAmount numeric(19,4), Included boolean)
+LANGUAGE sql AS $$
+  SELECT o.OverrideID, o.ClientID, o.FeeID, o.FeeTypeID, ft.FeeTypeName, o.ProcessID, o.StageID, o.Description, o.Amount, o.Amount, o.Percentage, o.Amount, o.Included
+  FROM DelinquencyStageFeeOverrides o LEFT JOIN DelinquencyFeeTypes ft ON ft.FeeTypeID = o.FeeTypeID
+  WHERE NOT o.IsDeleted ORDER BY o.ClientID, o.StageID, o.OverrideID;
+$$;
+
+-- Fee types, all and as a client posts them.
+CREATE OR REPLACE FUNCTION LoadDelinquencyFeeTypes()
+RETURNS TABLE (FeeTypeID integer, FeeTypeName varchar) LANGUAGE sql AS $$
+  SELECT f.FeeTypeID, f.FeeTypeName FROM DelinquencyFeeTypes f WHERE NOT f.IsDeleted ORDER BY f.FeeTypeName;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadDelinquencyClientFeeTypeSettings(p_clientid integer)
+RETURNS TABLE (FeeTypeID integer, FeeTypeName varchar, PostingCodeID integer, PostingCode varchar, ClientID integer)
+LANGUAGE sql AS $$
+  SELECT f.FeeTypeID, f.FeeTypeName, l.PostingCodeID, pc.PostingCode, l.ClientID
+  FROM DelinquencyFeeTypes f JOIN LinkClientPCtoDelinquencyFeeType l ON l.FeeTypeID = f.FeeTypeID AND l.ClientID = p_clientid
+  LEFT JOIN PostingCodes pc ON pc.PostingCodeID = l.PostingCodeID
+  WHERE NOT f.IsDeleted ORDER BY f.FeeTypeName;
+$$;
+
+-- frmConfigDelinquency: a client's processes with their charge posting codes.
+CREATE OR REPLACE FUNCTION LoadDelinquencyClientSettings(p_clientid integer)
+RETURNS TABLE (DelinquencyProcessID integer, ProcessName varchar, ClientID integer, PostingCodeID integer, PostingCode varchar)
+LANGUAGE sql AS $$
+  SELECT l.DelinquencyProcessID, p.ProcessName, l.ClientID, l.PostingCodeID, pc.PostingCode
+  FROM LinkClientPCtoDelinquencyProcess l LEFT JOIN DelinquencyProcesses p ON p.ProcessID = l.DelinquencyProcessID
+  LEFT JOIN PostingCodes pc ON pc.PostingCodeID = l.PostingCodeID
+  WHERE l.ClientID = p_clientid ORDER BY p.ProcessName, pc.PostingCode;
+$$;
+
+-- DelinquencyProcessing: every client's process links (the caller also reads a second set, the
+-- fee-type links, which the stand-in's one result set cannot carry; see LoadDelinquencyClientFeeTypeSettings).
+CREATE OR REPLACE FUNCTION LoadClientDelinquencySettings()
+RETURNS TABLE (DelinquencyProcessID integer, ClientID integer, PostingCodeID integer)
+LANGUAGE sql AS $$
+  SELECT l.DelinquencyProcessID, l.ClientID, l.PostingCodeID FROM LinkClientPCtoDelinquencyProcess l ORDER BY l.ClientID, l.DelinquencyProcessID;
+$$;
+
+-- frmDelinquencyClientSelect: the clients the user may run delinquency for, with how many
+-- processes and fee types each has configured.
+CREATE OR REPLACE FUNCTION LoadDelinquencyClients(p_userid integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, DPCount integer, DFTCount integer)
+LANGUAGE sql AS $$
+  SELECT c.ClientID, c.ClientName,
+         (SELECT count(DISTINCT l.DelinquencyProcessID) FROM LinkClientPCtoDelinquencyProcess l WHERE l.ClientID = c.ClientID)::integer,
+         (SELECT count(DISTINCT l.FeeTypeID) FROM LinkClientPCtoDelinquencyFeeType l WHERE l.ClientID = c.ClientID)::integer
+  FROM Clients c WHERE NOT c.IsDeleted AND NOT c.InActive ORDER BY c.ClientName;
+$$;
+
+-- frmDelinquencyFilter: vendors (collection firms) named on delinquencies.
+CREATE OR REPLACE FUNCTION LoadDelinquencyVendors()
+RETURNS TABLE (VendorID integer, VendorName varchar) LANGUAGE sql AS $$
+  SELECT v.VendorID, v.VendorName FROM Vendors v WHERE v.VendorID IN (SELECT d.VendorID FROM Delinquencies d WHERE d.VendorID IS NOT NULL) ORDER BY v.VendorName;
+$$;
+
+-- frmDelinquencyClientSelect: delinquency runs saved before (DelinquencyPosts).
+CREATE OR REPLACE FUNCTION LoadDelinquencyPastPostings()
+RETURNS TABLE (PostID integer, DateCreated timestamp, UsersName varchar) LANGUAGE sql AS $$
+  SELECT p.PostID, p.DateCreated, (COALESCE(e.FirstName || ' ', '') || COALESCE(e.LastName, ''))::varchar
+  FROM DelinquencyPosts p LEFT JOIN Employees e ON e.EmployeeID = p.CreatedBy ORDER BY p.DateCreated DESC;
+$$;
+
+-- Delinquency process runs: the open delinquencies of a client with account details.
+CREATE OR REPLACE FUNCTION LoadDelinquencyOpenProcessesByClient(p_clientid integer)
+RETURNS TABLE (DelinquencyID integer, ClientID integer, GroupID integer, UnitID integer, UnitAccountID integer, AccountNumber varchar, ProcessID integer, StageID integer,
+               TAcctID integer, DelinquencyDate timestamp, NextActionDate timestamp, ManualProcessOnly boolean, IsCurrent boolean, Address varchar, LastName varchar,
+               LotNumber varchar, DelinquentAmount numeric(19,4), VendorID integer)
+LANGUAGE sql AS $$
+  SELECT r.DelinquencyID, r.ClientID, r.GroupID, r.UnitID, r.UnitAccountID, r.AccountNumber, r.ProcessID, r.StageID, r.TAcctID, r.DelinquencyDate, r.NextActionDate,
+         r.ManualProcessOnly, r.IsCurrent, r.Address,
+         (SELECT ct.LastName FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID WHERE l.UnitAccountID = r.UnitAccountID ORDER BY ct.ContactID LIMIT 1),
+         r.LotNumberSort::varchar, r.CurrentBal, r.VendorID
+  FROM payments_delinquency_rows() r WHERE r.ClientID = p_clientid AND r.Closed = 0 AND NOT r.IsDeleted ORDER BY r.AccountNumber, r.ProcessID;
+$$;
+
+-- 070 ARAutomation: open delinquencies of a client with what is still owed on them and whether
+-- their stage closes itself.
+CREATE OR REPLACE FUNCTION LoadDelinquencyProcessesToCloseByClient(p_clientid integer)
+RETURNS TABLE (DelinquencyID integer, UnitAccountID integer, ProcessID integer, StageID integer, DelinquentAmount numeric(19,4), AutoClose boolean)
+LANGUAGE sql AS $$
+  SELECT r.DelinquencyID, r.UnitAccountID, r.ProcessID, r.StageID, GREATEST(r.CurrentBal, 0), COALESCE(s.AutoClose, false)
+  FROM payments_delinquency_rows() r LEFT JOIN DelinquencyStages s ON s.StageID = r.StageID
+  WHERE r.ClientID = p_clientid AND r.Closed = 0 AND NOT r.IsDeleted;
+$$;
+
+-- 070 ARAutomation: each homeowner account's delinquency stage code and accounting hold.
+CREATE OR REPLACE FUNCTION GetAllClientDelinquencyStatuses()
+RETURNS TABLE (UnitAccountID integer, ClientID integer, StageCode varchar, AccountingHold boolean)
+LANGUAGE sql AS $$
+  SELECT DISTINCT ON (r.UnitAccountID) r.UnitAccountID, r.ClientID, r.StageCode, COALESCE(s.StatementHold, false)
+  FROM payments_delinquency_rows() r LEFT JOIN DelinquencyStages s ON s.StageID = r.StageID
+  WHERE r.Closed = 0 AND NOT r.IsDeleted ORDER BY r.UnitAccountID, s.DisplayOrder DESC;
+$$;
+
+-- DelinquencyProcessing (super advance): the furthest stage reached by the open delinquencies of an account on a transaction account.
+CREATE OR REPLACE FUNCTION GetCurrentMostAdvancedDelStageID(p_unitaccountid integer, p_tacctid integer)
+RETURNS TABLE (StageID integer) LANGUAGE sql AS $$
+  SELECT COALESCE((SELECT d.StageID FROM Delinquencies d JOIN DelinquencyStages s ON s.StageID = d.StageID
+                   WHERE d.UnitAccountID = p_unitaccountid AND (COALESCE(p_tacctid, 0) = 0 OR d.TAcctID = p_tacctid) AND COALESCE(d.Closed, 0) = 0 AND NOT COALESCE(d.IsDeleted, false)
+                   ORDER BY s.DisplayOrder DESC LIMIT 1), 0);
+$$;
+
+-- DelinquencyProcessing (super advance): a delinquency moved to the given stage on the statement date.
+CREATE OR REPLACE FUNCTION SuperAdvanceDelinquency(p_stageid integer, p_delinquencyid integer, p_date timestamp, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE Delinquencies SET StageID = p_stageid, AsOfDate = p_date, LastModified = LOCALTIMESTAMP, ModifiedBy = p_userid
+  WHERE DelinquencyID = p_delinquencyid AND p_stageid > 0;
+  INSERT INTO DelinquencyActions (DelinquencyID, StageID, Action, ActionDate)
+  SELECT p_delinquencyid, p_stageid, 'Advanced to stage ' || COALESCE(s.StageName, ''), COALESCE(p_date, LOCALTIMESTAMP) FROM DelinquencyStages s WHERE s.StageID = p_stageid;
+$$;
+
+-- DelinquencyProcessing: single-step delinquencies are closed once their step ran.
+CREATE OR REPLACE FUNCTION CleanUpSingleStepDelinquencies()
+RETURNS void LANGUAGE sql AS $$
+  UPDATE Delinquencies d SET Closed = 1, DateClosed = LOCALTIMESTAMP
+  FROM DelinquencyProcesses p WHERE p.ProcessID = d.ProcessID AND p.SingleStepProcess AND COALESCE(d.Closed, 0) = 0
+    AND EXISTS (SELECT 1 FROM DelinquencyActions a WHERE a.DelinquencyID = d.DelinquencyID AND NOT COALESCE(a.IsDeleted, false));
+$$;
+
+-- frmDelinquency: after a save, web access of the homeowner account follows its open stages.
+CREATE OR REPLACE FUNCTION SetDelinquencyWebAccessByUnitAccount(p_unitaccountid integer, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE UnitAccounts SET WebAccessDisabled = EXISTS (
+    SELECT 1 FROM Delinquencies d JOIN DelinquencyStages s ON s.StageID = d.StageID
+    WHERE d.UnitAccountID = p_unitaccountid AND COALESCE(d.Closed, 0) = 0 AND NOT COALESCE(d.IsDeleted, false) AND COALESCE(s.DoNotAllowWebLogin, false))
+  WHERE UnitAccountID = p_unitaccountid;
+$$;
+
+-- Letters: everyone on a homeowner account a delinquency letter goes to, at the account's address.
+CREATE OR REPLACE FUNCTION GetAllDelinquencyLetterRecipients(p_unitaccountid integer)
+RETURNS TABLE (ContactID integer, UnitAccountID integer, FirstName varchar, LastName varchar, DisplayName varchar, MailingAddress1 varchar, MailingAddress2 varchar,
+               MailingUnitNumber varchar, MailingCity varchar, MailingState varchar, MailingZip varchar, DeliveryMethod integer)
+LANGUAGE sql AS $$
+  SELECT c.ContactID, l.UnitAccountID, c.FirstName, c.LastName, (COALESCE(c.FirstName || ' ', '') || COALESCE(c.LastName, ''))::varchar,
+         u.Address1, u.Address2, u.UnitNumber, u.City, u.State, u.ZipCode, 0
+  FROM LinkContactToUnitAccount l JOIN Contacts c ON c.ContactID = l.ContactID
+  JOIN UnitAccounts ua ON ua.UnitAccountID = l.UnitAccountID LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  WHERE l.UnitAccountID = p_unitaccountid AND NOT c.IsDeleted ORDER BY c.ContactID;
+$$;
+
+-- Open charges for late fees and delinquency: by client with a posting-code filter (the form
+-- builds it on t, ARTransactions), by client, by homeowner account.
+CREATE OR REPLACE FUNCTION payments_open_charges(p_clientid integer, p_unitaccountid integer, p_from timestamp, p_to timestamp)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, UnitID integer, GroupID integer, AccountNumber varchar, TAcctID integer, TacctName varchar,
+               PostingCodeID integer, PostingCode varchar, CostCenterID integer, PostingDate timestamp, Description varchar, Amount numeric(19,4), Balance numeric(19,4),
+               IsCurrent boolean, DelinquencyID integer, IsInterest boolean)
+LANGUAGE sql AS $$
+  SELECT o.ARTransactionID, o.ClientID, o.UnitAccountID, ua.UnitID, ua.GroupID, ua.AccountNumber, o.TAcctID, ta.TAcctName, o.PostingCodeID, pc.PostingCode,
+         o.CostCenterID, o.PostingDate, o.Description, o.Amount, o.OpenAmount, o.IsCurrent, t.DelinquencyID, o.IsInterest
+  FROM payments_open_items() o JOIN ARTransactions t ON t.ARTransactionID = o.ARTransactionID
+  LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = o.UnitAccountID LEFT JOIN TransactionAccounts ta ON ta.TAcctID = o.TAcctID
+  LEFT JOIN PostingCodes pc ON pc.PostingCodeID = o.PostingCodeID
+  WHERE o.Amount > 0 AND o.OpenAmount > 0 AND (p_clientid IS NULL OR o.ClientID = p_clientid) AND (p_unitaccountid IS NULL OR o.UnitAccountID = p_unitaccountid)
+    AND o.PostingDate >= COALESCE(p_from, '-infinity') AND o.PostingDate <= COALESCE(p_to, 'infinity')
+  ORDER BY ua.AccountNumber, o.PostingDate, o.ARTransactionID;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadOpenDelinquencyChargesByClientAndPC(p_clientid integer, p_from timestamp, p_to timestamp, p_pcfilter text)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, UnitID integer, GroupID integer, AccountNumber varchar, TAcctID integer, TacctName varchar,
+               PostingCodeID integer, PostingCode varchar, CostCenterID integer, PostingDate timestamp, Description varchar, Amount numeric(19,4), Balance numeric(19,4),
+               IsCurrent boolean, DelinquencyID integer, IsInterest boolean)
+LANGUAGE plpgsql AS $$
+BEGIN
+  RETURN QUERY EXECUTE 'SELECT t.* FROM payments_open_charges($1, NULL, $2, $3) t WHERE ' || COALESCE(NULLIF(trim(p_pcfilter), ''), 'true') || CASE WHEN p_pcfilter LIKE '%(%' AND p_pcfilter NOT LIKE '%)%' THEN ')' ELSE '' END
+    USING p_clientid, p_from, p_to;
+END $$;
+
+CREATE OR REPLACE FUNCTION LoadOpenDelinquencyChargesByClientShort(p_clientid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, UnitID integer, GroupID integer, AccountNumber varchar, TAcctID integer, TacctName varchar,
+               PostingCodeID integer, PostingCode varchar, CostCenterID integer, PostingDate timestamp, Description varchar, Amount numeric(19,4), Balance numeric(19,4),
+               IsCurrent boolean, DelinquencyID integer, IsInterest boolean)
+LANGUAGE sql AS $$ SELECT * FROM payments_open_charges(p_clientid, NULL, NULL, NULL) $$;
+
+CREATE OR REPLACE FUNCTION LoadOpenDelinquencyChargesByUnitAccount(p_unitaccountid integer, p_clientid integer, p_postingdate timestamp, p_enddate timestamp)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, UnitID integer, GroupID integer, AccountNumber varchar, TAcctID integer, TacctName varchar,
+               PostingCodeID integer, PostingCode varchar, CostCenterID integer, PostingDate timestamp, Description varchar, Amount numeric(19,4), Balance numeric(19,4),
+               IsCurrent boolean, DelinquencyID integer, IsInterest boolean)
+LANGUAGE sql AS $$ SELECT * FROM payments_open_charges(p_clientid, p_unitaccountid, p_postingdate, p_enddate) $$;
+
+-- Late fees: each homeowner account's balance up to a date by transaction account.
+CREATE OR REPLACE FUNCTION LoadOpenBalancesByClientToDate(p_clientid integer, p_todate timestamp)
+RETURNS TABLE (UnitAccountID integer, UnitID integer, GroupID integer, AccountNumber varchar, TAcctID integer, Balance numeric(19,4), IsCurrent boolean)
+LANGUAGE sql AS $$
+  SELECT t.UnitAccountID, ua.UnitID, ua.GroupID, ua.AccountNumber, t.TAcctID, sum(t.Amount), COALESCE(ua.IsCurrent, true)
+  FROM ARTransactions t JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID
+  WHERE t.ClientID = p_clientid AND t.PostingDate <= COALESCE(p_todate, 'infinity') AND NOT COALESCE(t.IsDeleted, false)
+  GROUP BY t.UnitAccountID, ua.UnitID, ua.GroupID, ua.AccountNumber, t.TAcctID, ua.IsCurrent
+  ORDER BY ua.AccountNumber, t.TAcctID;
+$$;
+
+-- Late fees: each homeowner account's last payment on a transaction account up to a date.
+CREATE OR REPLACE FUNCTION LoadLastPaymentDataByClientByTAcct(p_clientid integer, p_todate timestamp, p_tacctid integer)
+RETURNS TABLE (UnitAccountID integer, TAcctID integer, LastPaymentDate timestamp, LastPaymentAmount numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT DISTINCT ON (t.UnitAccountID) t.UnitAccountID, t.TAcctID, t.PostingDate, -t.Amount
+  FROM ARTransactions t WHERE t.ClientID = p_clientid AND t.TAcctID = p_tacctid AND t.Amount < 0 AND t.PostingDate <= COALESCE(p_todate, 'infinity')
+    AND NOT COALESCE(t.IsDeleted, false) AND NOT COALESCE(t.Reversed, false)
+  ORDER BY t.UnitAccountID, t.PostingDate DESC, t.ARTransactionID DESC;
+$$;
+
+-- Late-fee exceptions of a client's accounts, and of one account (ucLateFeeExceptions).
+CREATE OR REPLACE FUNCTION GetLateFeeExceptionsByClient(p_clientid integer)
+RETURNS TABLE (ExceptionID integer, UnitAccountID integer, StartDate timestamp, EndDate timestamp, LateFee boolean, Interest boolean, Delinquency boolean, Reason varchar)
+LANGUAGE sql AS $$
+  SELECT e.ExceptionID, e.UnitAccountID, e.StartDate, e.EndDate, e.LateFee, e.Interest, e.Delinquency, e.Reason
+  FROM LateFeeExceptions e JOIN UnitAccounts ua ON ua.UnitAccountID = e.UnitAccountID
+  WHERE ua.ClientID = p_clientid AND NOT e.IsDeleted ORDER BY e.UnitAccountID, e.StartDate;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadLateFeeExceptions(p_unitaccountid integer)
+RETURNS TABLE (ExceptionID integer, UnitAccountID integer, StartDate timestamp, EndDate timestamp, LateFee boolean, Interest boolean, Delinquency boolean, Reason varchar,
+               CreatedBy integer, DateCreated timestamp)
+LANGUAGE sql AS $$
+  SELECT e.ExceptionID, e.UnitAccountID, e.StartDate, e.EndDate, e.LateFee, e.Interest, e.Delinquency, e.Reason, e.CreatedBy, e.DateCreated
+  FROM LateFeeExceptions e WHERE e.UnitAccountID = p_unitaccountid AND NOT e.IsDeleted ORDER BY e.StartDate DESC;
+$$;
+
+-- frmCollectionPolicy: a client's collection policy text.
+CREATE OR REPLACE FUNCTION LoadClientCollectionPolicy(p_clientid integer)
+RETURNS TABLE (CollectionPolicy text) LANGUAGE sql AS $$
+  SELECT c.CollectionPolicy FROM Clients c WHERE c.ClientID = p_clientid;
+$$;
+
+CREATE OR REPLACE FUNCTION SaveClientCollectionPolicy(p_clientid integer, p_collectionpolicy text)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE Clients SET CollectionPolicy = p_collectionpolicy WHERE ClientID = p_clientid;
+$$;
+
+-- Manual process reasons: the ID of a reason text (added when new); and frmManualProcessReason's save.
+CREATE OR REPLACE FUNCTION GetManualReasonID(p_reason varchar, p_userid integer)
+RETURNS TABLE (MRID integer) LANGUAGE plpgsql AS $$
+DECLARE id integer;
+BEGIN
+  SELECT r.ID INTO id FROM ManualProcessReasons r WHERE r.ReasonText = p_reason AND NOT r.IsDeleted ORDER BY r.ID LIMIT 1;
+  IF id IS NULL THEN
+    INSERT INTO ManualProcessReasons (ReasonText, CreatedBy) VALUES (p_reason, p_userid) RETURNING ManualProcessReasons.ID INTO id;
+  END IF;
+  RETURN QUERY SELECT id;
+END $$;
+
+CREATE OR REPLACE FUNCTION SaveManualProcessReason(p_id integer, p_reasontext varchar, p_isdeleted boolean)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE id integer := p_id;
+BEGIN
+  IF COALESCE(id, 0) = 0 THEN
+    INSERT INTO ManualProcessReasons (ReasonText, IsDeleted) VALUES (p_reasontext, COALESCE(p_isdeleted, false)) RETURNING ManualProcessReasons.ID INTO id;
+  ELSE
+    UPDATE ManualProcessReasons SET ReasonText = p_reasontext, IsDeleted = COALESCE(p_isdeleted, false) WHERE ManualProcessReasons.ID = id;
+  END IF;
+  RETURN QUERY SELECT id;
+END $$;
+
+-- Delinquency letter batches (frmBatchReprint): batches since a date; their letters; saving both.
+CREATE OR REPLACE FUNCTION LoadDelinquencyPrintBatches(p_sincedate timestamp)
+RETURNS TABLE (BatchID integer, BatchDate timestamp, CreatedUser varchar, LetterCount integer)
+LANGUAGE sql AS $$
+  SELECT b.BatchID, b.BatchDate, (COALESCE(e.FirstName || ' ', '') || COALESCE(e.LastName, ''))::varchar,
+         (SELECT count(*) FROM DelinquencyPrintBatchItems i WHERE i.BatchID = b.BatchID)::integer
+  FROM DelinquencyPrintBatches b LEFT JOIN Employees e ON e.EmployeeID = b.CreatedBy
+  WHERE b.BatchDate >= COALESCE(p_sincedate, '-infinity') ORDER BY b.BatchDate DESC;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadDelinquencyPrintBatchItems(p_batchid integer)
+RETURNS TABLE (BatchID integer, DelinquencyID integer, DelinquencyActionID integer, TemplateID integer, Template varchar, ClientID integer, ClientName varchar,
+               GroupID integer, AccountNumber varchar, DisplayName varchar, AsOfDate timestamp, TAcctID integer, SendToAllAddresses boolean, OverrideMailMatrix boolean, MailingType integer)
+LANGUAGE sql AS $$
+  SELECT i.BatchID, i.DelinquencyID, i.DelinquencyActionID, i.TemplateID, NULL::varchar, i.ClientID, c.ClientName, i.GroupID, ua.AccountNumber,
+         payments_owner_name(d.UnitAccountID), i.AsOfDate, i.TAcctID, i.SendToAllAddresses, i.OverrideMailMatrix, i.MailingType
+  FROM DelinquencyPrintBatchItems i LEFT JOIN Clients c ON c.ClientID = i.ClientID
+  LEFT JOIN Delinquencies d ON d.DelinquencyID = i.DelinquencyID LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = d.UnitAccountID
+  WHERE i.BatchID = p_batchid ORDER BY c.ClientName, ua.AccountNumber;
+$$;
+
+CREATE OR REPLACE FUNCTION SaveDelinquencyPrintBatch(p_rundate timestamp, p_userid integer)
+RETURNS TABLE (BatchID integer) LANGUAGE sql AS $$
+  INSERT INTO DelinquencyPrintBatches (BatchDate, CreatedBy) VALUES (p_rundate, p_userid) RETURNING BatchID;
+$$;
+
+CREATE OR REPLACE FUNCTION SaveDelinquencyPrintBatchItem(p_batchid integer, p_delinquencyid integer, p_delinquencyactionid integer, p_templateid integer, p_clientid integer,
+  p_groupid integer, p_asofdate timestamp, p_tacctid integer, p_sendtoalladdresses boolean, p_overridemailmatrix boolean, p_mailingtype integer, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  INSERT INTO DelinquencyPrintBatchItems (BatchID, DelinquencyID, DelinquencyActionID, TemplateID, ClientID, GroupID, AsOfDate, TAcctID, SendToAllAddresses,
+                                          OverrideMailMatrix, MailingType, CreatedBy)
+  VALUES (p_batchid, p_delinquencyid, p_delinquencyactionid, p_templateid, p_clientid, p_groupid, p_asofdate, p_tacctid, COALESCE(p_sendtoalladdresses, false),
+          COALESCE(p_overridemailmatrix, false), p_mailingtype, p_userid);
+$$;
+
+-- 002 frmDelinquencyProcess: how many notification processes (of a name; violation 0 or delinquency 1) there are.
+CREATE OR REPLACE FUNCTION GetCountNotificationProcesses(p_name varchar, p_type integer)
+RETURNS TABLE (ProcessCount integer) LANGUAGE sql AS $$
+  SELECT CASE WHEN p_type = 1
+              THEN (SELECT count(*) FROM DelinquencyProcesses p WHERE NOT p.IsDeleted AND (COALESCE(p_name, '') = '' OR p.ProcessName = p_name))
+              ELSE (SELECT count(*) FROM NotificationProcesses n WHERE NOT COALESCE(n.IsDeleted, false) AND (COALESCE(p_name, '') = '' OR n.ProcessName = p_name)) END::integer;
+$$;

@@ -167,7 +167,10 @@ CREATE TABLE IF NOT EXISTS DelinquencyStageFeeOverrides (
   OverrideID serial PRIMARY KEY,
   ClientID integer,
   FeeID integer,
+  FeeTypeID integer,
+  ProcessID integer,
   StageID integer,
+  Description varchar(255),
   Amount numeric(19,4),
   Percentage numeric(19,4),
   Included boolean NOT NULL DEFAULT true,
@@ -292,4 +295,88 @@ CREATE TABLE IF NOT EXISTS NonStandardACHSettings (
   RecordType integer,
   SettingTypeID integer,
   OverrideValue varchar(100)
+);
+
+-- Delinquency processes (DelinquencyProcess(row)); their stages are DelinquencyStages.
+CREATE TABLE IF NOT EXISTS DelinquencyProcesses (
+  ProcessID serial PRIMARY KEY,
+  ProcessName varchar(100),
+  ProcessType integer NOT NULL DEFAULT 0,
+  ProcessOrder integer NOT NULL DEFAULT 0,
+  SingleStepProcess boolean NOT NULL DEFAULT false,
+  CombineFees boolean NOT NULL DEFAULT false,
+  GroupTransactions boolean NOT NULL DEFAULT false,
+  DaysToStartProcess integer NOT NULL DEFAULT 0,
+  MinimumBalance numeric(19,4) NOT NULL DEFAULT 0,
+  MaximumBalance numeric(19,4) NOT NULL DEFAULT 0,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+-- Kinds of delinquency fees (DelinquencyFeeType(row)).
+CREATE TABLE IF NOT EXISTS DelinquencyFeeTypes (
+  FeeTypeID serial PRIMARY KEY,
+  FeeTypeName varchar(100),
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+-- Reasons a delinquency is processed by hand only (frmManualProcessReason, GetManualReasonID).
+CREATE TABLE IF NOT EXISTS ManualProcessReasons (
+  ID serial PRIMARY KEY,
+  ReasonText varchar(255),
+  CreatedBy integer,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+-- Homeowner accounts kept out of late fees or interest for a time (ucLateFeeExceptions).
+CREATE TABLE IF NOT EXISTS LateFeeExceptions (
+  ExceptionID serial PRIMARY KEY,
+  UnitAccountID integer,
+  StartDate timestamp,
+  EndDate timestamp,
+  LateFee boolean NOT NULL DEFAULT true,
+  Interest boolean NOT NULL DEFAULT false,
+  Delinquency boolean NOT NULL DEFAULT false,
+  Reason varchar(255),
+  CreatedBy integer,
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+-- Delinquency letter batches and their letters (frmBatchReprint).
+CREATE TABLE IF NOT EXISTS DelinquencyPrintBatches (
+  BatchID serial PRIMARY KEY,
+  BatchDate timestamp,
+  CreatedBy integer,
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP
+);
+
+CREATE TABLE IF NOT EXISTS DelinquencyPrintBatchItems (
+  ItemID serial PRIMARY KEY,
+  BatchID integer,
+  DelinquencyID integer,
+  DelinquencyActionID integer,
+  TemplateID integer,
+  ClientID integer,
+  GroupID integer,
+  AsOfDate timestamp,
+  TAcctID integer,
+  SendToAllAddresses boolean NOT NULL DEFAULT false,
+  OverrideMailMatrix boolean NOT NULL DEFAULT false,
+  MailingType integer,
+  CreatedBy integer
+);
+
+-- Late-fee processes (002 LateFeeProcess; SaveLateFeeProcess).
+CREATE TABLE IF NOT EXISTS LateFeeProcesses (
+  LateFeeProcessID serial PRIMARY KEY,
+  ClientID integer,
+  ProcessName varchar(100),
+  Amount numeric(19,4),
+  Percentage numeric(19,4),
+  MinimumBalance numeric(19,4),
+  DaysLate integer,
+  PostingCodeID integer,
+  CreatedBy integer,
+  LastModified timestamp,
+  IsDeleted boolean NOT NULL DEFAULT false
 );

@@ -192,3 +192,68 @@ ALTER TABLE Payments ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT false;
 
 ALTER TABLE Banks ADD COLUMN IF NOT EXISTS BranchIdentifier varchar(50);
 ALTER TABLE Banks ADD COLUMN IF NOT EXISTS ACHClientsActive text;
+ALTER TABLE Clients ADD COLUMN IF NOT EXISTS CollectionPolicy text;
+ALTER TABLE UnitAccounts ADD COLUMN IF NOT EXISTS WebAccessDisabled boolean DEFAULT false;
+
+CREATE TABLE IF NOT EXISTS Delinquencies (DelinquencyID serial PRIMARY KEY);
+ALTER TABLE Delinquencies ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE Delinquencies ADD COLUMN IF NOT EXISTS GroupID integer;
+ALTER TABLE Delinquencies ADD COLUMN IF NOT EXISTS UnitID integer;
+ALTER TABLE Delinquencies ADD COLUMN IF NOT EXISTS UnitAccountID integer;
+ALTER TABLE Delinquencies ADD COLUMN IF NOT EXISTS ProcessID integer;
+ALTER TABLE Delinquencies ADD COLUMN IF NOT EXISTS StageID integer;
+ALTER TABLE Delinquencies ADD COLUMN IF NOT EXISTS TAcctID integer;
+ALTER TABLE Delinquencies ADD COLUMN IF NOT EXISTS DelinquencyDate timestamp;
+ALTER TABLE Delinquencies ADD COLUMN IF NOT EXISTS Description text;
+ALTER TABLE Delinquencies ADD COLUMN IF NOT EXISTS FeeAmount numeric(19,4);
+ALTER TABLE Delinquencies ADD COLUMN IF NOT EXISTS ManualProcessOnly boolean DEFAULT false;
+ALTER TABLE Delinquencies ADD COLUMN IF NOT EXISTS ManualReasonID integer;
+ALTER TABLE Delinquencies ADD COLUMN IF NOT EXISTS VendorID integer;
+ALTER TABLE Delinquencies ADD COLUMN IF NOT EXISTS Closed integer DEFAULT 0;
+ALTER TABLE Delinquencies ADD COLUMN IF NOT EXISTS DateClosed timestamp;
+ALTER TABLE Delinquencies ADD COLUMN IF NOT EXISTS AsOfDate timestamp;
+ALTER TABLE Delinquencies ADD COLUMN IF NOT EXISTS NextActionDate timestamp;
+ALTER TABLE Delinquencies ADD COLUMN IF NOT EXISTS BatchID integer;
+ALTER TABLE Delinquencies ADD COLUMN IF NOT EXISTS CreatedBy integer;
+ALTER TABLE Delinquencies ADD COLUMN IF NOT EXISTS DateCreated timestamp DEFAULT LOCALTIMESTAMP;
+ALTER TABLE Delinquencies ADD COLUMN IF NOT EXISTS LastModified timestamp;
+ALTER TABLE Delinquencies ADD COLUMN IF NOT EXISTS ModifiedBy integer;
+ALTER TABLE Delinquencies ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT false;
+
+CREATE TABLE IF NOT EXISTS DelinquencyStages (StageID serial PRIMARY KEY);
+ALTER TABLE DelinquencyStages ADD COLUMN IF NOT EXISTS ProcessID integer;
+ALTER TABLE DelinquencyStages ADD COLUMN IF NOT EXISTS StageName varchar(100);
+ALTER TABLE DelinquencyStages ADD COLUMN IF NOT EXISTS StageCode varchar(20);
+ALTER TABLE DelinquencyStages ADD COLUMN IF NOT EXISTS DisplayOrder integer DEFAULT 0;
+ALTER TABLE DelinquencyStages ADD COLUMN IF NOT EXISTS ManualStage boolean DEFAULT false;
+ALTER TABLE DelinquencyStages ADD COLUMN IF NOT EXISTS FollowUpDays integer DEFAULT 0;
+ALTER TABLE DelinquencyStages ADD COLUMN IF NOT EXISTS AutoClose boolean DEFAULT false;
+ALTER TABLE DelinquencyStages ADD COLUMN IF NOT EXISTS StatementHold boolean DEFAULT false;
+ALTER TABLE DelinquencyStages ADD COLUMN IF NOT EXISTS DoNotAllowWebLogin boolean DEFAULT false;
+ALTER TABLE DelinquencyStages ADD COLUMN IF NOT EXISTS LastModified timestamp;
+ALTER TABLE DelinquencyStages ADD COLUMN IF NOT EXISTS ModifiedBy integer;
+ALTER TABLE DelinquencyStages ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT false;
+
+CREATE TABLE IF NOT EXISTS DelinquencyActions (DelinquencyActionID serial PRIMARY KEY);
+ALTER TABLE DelinquencyActions ADD COLUMN IF NOT EXISTS DelinquencyID integer;
+ALTER TABLE DelinquencyActions ADD COLUMN IF NOT EXISTS StageID integer;
+ALTER TABLE DelinquencyActions ADD COLUMN IF NOT EXISTS Action text;
+ALTER TABLE DelinquencyActions ADD COLUMN IF NOT EXISTS ActionDate timestamp;
+ALTER TABLE DelinquencyActions ADD COLUMN IF NOT EXISTS ActionType integer;
+ALTER TABLE DelinquencyActions ADD COLUMN IF NOT EXISTS FeeAmount numeric(19,4);
+ALTER TABLE DelinquencyActions ADD COLUMN IF NOT EXISTS TemplateID integer;
+ALTER TABLE DelinquencyActions ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT false;
+
+CREATE TABLE IF NOT EXISTS DelinquencyOverrides (OverrideID serial PRIMARY KEY);
+ALTER TABLE DelinquencyOverrides ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE DelinquencyOverrides ADD COLUMN IF NOT EXISTS ProcessID integer;
+ALTER TABLE DelinquencyOverrides ADD COLUMN IF NOT EXISTS StageID integer;
+ALTER TABLE DelinquencyOverrides ADD COLUMN IF NOT EXISTS Excluded boolean DEFAULT false;
+ALTER TABLE DelinquencyOverrides ADD COLUMN IF NOT EXISTS ManualStage boolean;
+ALTER TABLE DelinquencyOverrides ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT false;
+
+CREATE TABLE IF NOT EXISTS Vendors (VendorID serial PRIMARY KEY);
+ALTER TABLE Vendors ADD COLUMN IF NOT EXISTS VendorName varchar(100);
+CREATE TABLE IF NOT EXISTS NotificationProcesses (ProcessID serial PRIMARY KEY);
+ALTER TABLE NotificationProcesses ADD COLUMN IF NOT EXISTS ProcessName varchar(100);
+ALTER TABLE NotificationProcesses ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT false;
