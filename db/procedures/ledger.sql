@@ -3,3 +3,615 @@
 -- SELECT * FROM name(a, b), binding parameters by position; output parameters are read from the
 -- columns of the same name. Each is written from what its callers send and read. Loaded by
 -- db/setup.sh after db/schema.sql.
+
+-- The first day of the fiscal year that holds the given day, for a client whose year starts in FYStartMonth.
+CREATE OR REPLACE FUNCTION ledger_fystart(ClientID integer, Day timestamp) RETURNS timestamp
+LANGUAGE sql STABLE AS $$
+  SELECT make_timestamp(extract(year FROM $2)::int - CASE WHEN extract(month FROM $2) < c.FYStartMonth THEN 1 ELSE 0 END,
+                        greatest(c.FYStartMonth, 1), 1, 0, 0, 0)
+  FROM Clients c WHERE c.ClientID = $1
+$$;
+
+-- frmChartofAccounts / frmMasterChartOfAccounts: the client's accounts with their type, category and
+-- balances (all time, and this fiscal year), each positive on the account type's normal side.
+CREATE OR REPLACE FUNCTION LoadChartOfAccountsWithFY(ClientID integer)
+RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer,
+  AccountType varchar, DebitPositive boolean, AcctCategoryID integer, CategoryName varchar, DisplayOrder integer,
+  ParentID integer, Description text, IsBankLink boolean, BankID integer, BankAccountNumber varchar,
+  CheckNumberSeries integer, StartingCheckNumber integer, ACHAccount boolean, ACHCompanyIDString varchar,
+  ShowBankAddress boolean, ShowLocation boolean, ShowFractional boolean, ShowAccountName boolean, UseName boolean,
+  UseOther boolean, OtherName varchar, Reserve boolean, TransferToReserve boolean, OverrideDigitalSignature boolean,
+  ThresholdAmount numeric, BankAccountRequestID integer, Inactive boolean, Balance numeric, FYBalance numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.ClientID, a.AccountNumber, a.AccountName, a.AccountTypeID, t.AccountType, coalesce(t.DebitPositive, true),
+    a.AcctCategoryID, c.CategoryName, a.DisplayOrder, a.ParentID, a.Description, a.IsBankLink, a.BankID, a.BankAccountNumber,
+    a.CheckNumberSeries, a.StartingCheckNumber, a.ACHAccount, a.ACHCompanyIDString, a.ShowBankAddress, a.ShowLocation,
+    a.ShowFractional, a.ShowAccountName, a.UseName, a.UseOther, a.OtherName, a.Reserve, a.TransferToReserve,
+    a.OverrideDigitalSignature, a.ThresholdAmount, a.BankAccountRequestID, a.Inactive,
+    coalesce(sum(CASE WHEN g.Debit = coalesce(t.DebitPositive, true) THEN g.Amount ELSE -g.Amount END), 0),
+    coalesce(sum(CASE WHEN g.PostingDate < ledger_fystart(a.ClientID, LOCALTIMESTAMP) THEN 0
+                      WHEN g.Debit = coalesce(t.DebitPositive, true) THEN g.Amount ELSE -g.Amount END), 0)
+  FROM Accounts a
+  LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+  LEFT JOIN AccountCategories c ON c.AcctCategoryID = a.AcctCategoryID
+  LEFT JOIN GeneralLedger g ON g.AccountID = a.AccountID AND NOT g.IsDeleted
+  WHERE a.ClientID = $1 AND NOT a.IsDeleted
+  GROUP BY a.AccountID, t.AccountType, t.DebitPositive, c.CategoryName
+  ORDER BY a.AccountNumber
+$$;
+
+-- frmChartofAccounts: the chart's accounts (AccountID, AccountNumber, AccountName) for a selection list.
+CREATE OR REPLACE FUNCTION LoadChartOfAccounts(ClientID integer)
+RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer,
+  AccountType varchar, AcctCategoryID integer, CategoryName varchar, DisplayOrder integer, ParentID integer,
+  Description text, IsBankLink boolean, BankID integer, Inactive boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.ClientID, a.AccountNumber, a.AccountName, a.AccountTypeID, t.AccountType, a.AcctCategoryID, c.CategoryName,
+    a.DisplayOrder, a.ParentID, a.Description, a.IsBankLink, a.BankID, a.Inactive
+  FROM Accounts a LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+  LEFT JOIN AccountCategories c ON c.AcctCategoryID = a.AcctCategoryID
+  WHERE a.ClientID = $1 AND NOT a.IsDeleted ORDER BY a.AccountNumber
+$$;
+
+-- The GL viewer's rows of one account (from a start date): each GL line with its account, cost
+-- center and the account type's side, and the debits and credits brought forward before the start.
+CREATE OR REPLACE FUNCTION LoadGLTransactionsForAccountByStartDate(AccountID integer, StartDate timestamp)
+RETURNS TABLE (GLID integer, TransactionID integer, ClientID integer, AccountID integer, AccountNumber varchar, AccountName varchar,
+  PostingDate timestamp, Source integer, Debit boolean, Amount numeric, Description varchar, LongDescription text,
+  CostCenterID integer, CostCenterName varchar, Reconciled boolean, DebitPositive boolean,
+  DebitBalForward numeric, CreditBalForward numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT g.GLID, g.TransactionID, g.ClientID, g.AccountID, a.AccountNumber, a.AccountName, g.PostingDate, g.Source, g.Debit,
+    g.Amount, g.Description, g.LongDescription, g.CostCenterID, cc.CostCenterName, g.Reconciled, coalesce(t.DebitPositive, true),
+    (SELECT coalesce(sum(b.Amount), 0) FROM GeneralLedger b WHERE b.AccountID = $1 AND b.Debit AND NOT b.IsDeleted AND b.PostingDate < $2),
+    (SELECT coalesce(sum(b.Amount), 0) FROM GeneralLedger b WHERE b.AccountID = $1 AND NOT b.Debit AND NOT b.IsDeleted AND b.PostingDate < $2)
+  FROM GeneralLedger g JOIN Accounts a ON a.AccountID = g.AccountID
+  LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+  LEFT JOIN CostCenters cc ON cc.CostCenterID = g.CostCenterID AND g.CostCenterID > 0
+  WHERE g.AccountID = $1 AND NOT g.IsDeleted AND g.PostingDate >= $2
+  ORDER BY g.PostingDate, g.GLID
+$$;
+
+-- The GL viewer without settings: every row of the account.
+CREATE OR REPLACE FUNCTION LoadGLTransactionsForGLID(AccountID integer)
+RETURNS TABLE (GLID integer, TransactionID integer, ClientID integer, AccountID integer, AccountNumber varchar, AccountName varchar,
+  PostingDate timestamp, Source integer, Debit boolean, Amount numeric, Description varchar, LongDescription text,
+  CostCenterID integer, CostCenterName varchar, Reconciled boolean, DebitPositive boolean,
+  DebitBalForward numeric, CreditBalForward numeric)
+LANGUAGE sql STABLE AS $$ SELECT * FROM LoadGLTransactionsForAccountByStartDate($1, '1899-01-01') $$;
+
+-- The GL viewer's detail pane: every line of one GL transaction.
+CREATE OR REPLACE FUNCTION LoadGLTransactionDetails(TransactionID integer)
+RETURNS TABLE (GLID integer, TransactionID integer, AccountID integer, AccountNumber varchar, AccountName varchar,
+  CostCenterName varchar, Description varchar, LongDescription text, Debit boolean, Amount numeric, PostingDate timestamp, Source integer)
+LANGUAGE sql STABLE AS $$
+  SELECT g.GLID, g.TransactionID, g.AccountID, a.AccountNumber, a.AccountName, cc.CostCenterName, g.Description, g.LongDescription,
+    g.Debit, g.Amount, g.PostingDate, g.Source
+  FROM GeneralLedger g LEFT JOIN Accounts a ON a.AccountID = g.AccountID
+  LEFT JOIN CostCenters cc ON cc.CostCenterID = g.CostCenterID AND g.CostCenterID > 0
+  WHERE g.TransactionID = $1 AND NOT g.IsDeleted ORDER BY g.Debit DESC, g.GLID
+$$;
+
+-- frmAccountCategories: the client's account categories.
+CREATE OR REPLACE FUNCTION LoadAccountCategories(ClientID integer)
+RETURNS SETOF AccountCategories LANGUAGE sql STABLE AS $$
+  SELECT * FROM AccountCategories c WHERE c.ClientID = $1 AND NOT c.IsDeleted ORDER BY c.DisplayOrder, c.CategoryName
+$$;
+
+-- AccountCategory.Save: insert (AcctCategoryID 0) or update; IsDeleted flags it; the id comes back in NewID.
+CREATE OR REPLACE FUNCTION SaveAccountCategory(AcctCategoryID integer, CategoryName varchar, ClientID integer, DisplayOrder integer,
+  IsDeleted boolean, UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF $1 > 0 THEN
+    UPDATE AccountCategories c SET CategoryName = $2, ClientID = $3, DisplayOrder = $4, IsDeleted = $5, LastModified = LOCALTIMESTAMP, ModifiedBy = $6
+    WHERE c.AcctCategoryID = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO AccountCategories (CategoryName, ClientID, DisplayOrder, IsDeleted, CreatedBy) VALUES ($2, $3, $4, $5, $6)
+    RETURNING AccountCategories.AcctCategoryID INTO NewID;
+  END IF;
+END $$;
+
+-- Chart of accounts import: how many of the client's accounts have GL rows (COACount), are named on
+-- invoice lines (InvCount), and how many of its posting codes are used on AR transactions (PCCount).
+CREATE OR REPLACE FUNCTION GetUsedCOAValues(ClientID integer, OUT COACount integer, OUT InvCount integer, OUT PCCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT (SELECT count(DISTINCT g.AccountID)::int FROM GeneralLedger g WHERE g.ClientID = $1 AND NOT g.IsDeleted),
+         (SELECT count(DISTINCT l.ExpenseGLAccountID)::int FROM InvoiceLineItems l JOIN Accounts a ON a.AccountID = l.ExpenseGLAccountID WHERE a.ClientID = $1),
+         (SELECT count(DISTINCT t.PostingCodeID)::int FROM ARTransactions t WHERE t.ClientID = $1 AND NOT t.IsDeleted)
+$$;
+
+-- Journal entries: the client's accounts for the line pickers (number, name, bank link, inactive).
+CREATE OR REPLACE FUNCTION LoadChartOfAccountsShortJE(ClientID integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, IsBankLink boolean, Inactive boolean, BankID integer, AccountTypeID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.AccountNumber, a.AccountName, a.IsBankLink, a.Inactive, a.BankID, a.AccountTypeID
+  FROM Accounts a WHERE a.ClientID = $1 AND NOT a.IsDeleted ORDER BY a.AccountNumber
+$$;
+
+-- Journal entries (read only): the one client of the entry, with the AP columns the client pickers read.
+CREATE OR REPLACE FUNCTION LoadAllAssignedClient(ClientID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, ClientCode varchar, APBasis integer, APAccountID integer, Inactive boolean, IsRentalClient integer)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName, c.ClientCode, c.APBasis, c.APGLAccountID, c.InActive, c.MainModule
+  FROM Clients c WHERE c.ClientID = $1
+$$;
+
+-- Memorized journal entries: the categories.
+CREATE OR REPLACE FUNCTION LoadRecurringGLCategories() RETURNS SETOF RecurringGLCategories
+LANGUAGE sql STABLE AS $$ SELECT * FROM RecurringGLCategories ORDER BY Category $$;
+
+-- frmJournalEntryDX: saves a memorized entry's setting (SettingID 0 inserts) and hands back its id.
+CREATE OR REPLACE FUNCTION SaveRecurringGLSetting(SettingID integer, ClientID integer, DisplayName varchar, StartDate timestamp,
+  EndDate timestamp, Frequency integer, PostingDay integer, RecGLCategoryID integer, EndType integer, LastUsed timestamp, UserID integer)
+RETURNS integer LANGUAGE plpgsql AS $$
+DECLARE id integer;
+BEGIN
+  IF $1 > 0 THEN
+    UPDATE RecurringGLSettings s SET ClientID = $2, DisplayName = $3, StartDate = $4, EndDate = $5, Frequency = $6, PostingDay = $7,
+      RecGLCategoryID = $8, EndType = $9, LastUsed = coalesce($10, s.LastUsed), LastModified = LOCALTIMESTAMP, ModifiedBy = $11
+    WHERE s.SettingID = $1;
+    RETURN $1;
+  ELSE
+    INSERT INTO RecurringGLSettings (ClientID, DisplayName, StartDate, EndDate, Frequency, PostingDay, RecGLCategoryID, EndType, LastUsed, CreatedBy)
+      VALUES ($2, $3, $4, $5, $6, $7, $8, $9, $10, $11) RETURNING RecurringGLSettings.SettingID INTO id;
+    RETURN id;
+  END IF;
+END $$;
+
+-- frmJournalEntryDX: saves one line of a memorized entry (EntryID 0 inserts) and hands back its id.
+CREATE OR REPLACE FUNCTION SaveRecurringGLEntry(EntryID integer, SettingID integer, Debit boolean, Amount numeric, ClientID integer,
+  Description varchar, AccountID integer, CostCenterID integer, UserID integer)
+RETURNS integer LANGUAGE plpgsql AS $$
+DECLARE id integer;
+BEGIN
+  IF $1 > 0 THEN
+    UPDATE RecurringGLEntries e SET SettingID = $2, Debit = $3, Amount = $4, ClientID = $5, Description = $6, AccountID = $7,
+      CostCenterID = $8, IsDeleted = false, LastModified = LOCALTIMESTAMP, ModifiedBy = $9
+    WHERE e.EntryID = $1;
+    RETURN $1;
+  ELSE
+    INSERT INTO RecurringGLEntries (SettingID, Debit, Amount, ClientID, Description, AccountID, CostCenterID, CreatedBy)
+      VALUES ($2, $3, $4, $5, $6, $7, $8, $9) RETURNING RecurringGLEntries.EntryID INTO id;
+    RETURN id;
+  END IF;
+END $$;
+
+-- frmRecurringGLEntries: the memorized entries that the given filter (T-SQL conditions on s, the
+-- setting, each beginning with AND) keeps, with the client, category and the total of the debits.
+CREATE OR REPLACE FUNCTION LoadAllRecurringJournalEntries(Filter text)
+RETURNS TABLE (SettingID integer, ClientID integer, ClientName varchar, DisplayName varchar, Category varchar, DebitAmount numeric,
+  LastUsed timestamp, StartDate timestamp, EndDate timestamp, Frequency integer, PostingDay integer, EndType integer, RecGLCategoryID integer)
+LANGUAGE plpgsql STABLE AS $$
+BEGIN
+  RETURN QUERY EXECUTE
+    'SELECT s.SettingID, s.ClientID, c.ClientName, s.DisplayName, k.Category,
+       (SELECT coalesce(sum(e.Amount), 0) FROM RecurringGLEntries e WHERE e.SettingID = s.SettingID AND e.Debit AND NOT e.IsDeleted),
+       s.LastUsed, s.StartDate, s.EndDate, s.Frequency, s.PostingDay, s.EndType, s.RecGLCategoryID
+     FROM RecurringGLSettings s JOIN Clients c ON c.ClientID = s.ClientID
+     LEFT JOIN RecurringGLCategories k ON k.CategoryID = s.RecGLCategoryID
+     WHERE NOT s.IsDeleted ' || replace(replace(replace(coalesce($1, ''), 'ISNULL(', 'coalesce('), 'dbo.', ''), '''1/1/2000''', '''2000-01-01''::timestamp') ||
+    ' ORDER BY c.ClientName, s.DisplayName';
+END $$;
+
+-- Whether today is a posting day of a schedule: started, not past its end (EndType 0: never ends),
+-- and not yet posted in the current period of the frequency (0 monthly, 1 quarterly, 2 semi-annually,
+-- 3 annually).
+CREATE OR REPLACE FUNCTION IsTodayInScheduleWindow(Frequency integer, StartDate timestamp, EndType integer, EndDate timestamp, LastUsed timestamp)
+RETURNS integer LANGUAGE sql STABLE AS $$
+  SELECT CASE WHEN coalesce($2, '-infinity') > LOCALTIMESTAMP THEN 0
+              WHEN coalesce($3, 0) <> 0 AND $4 IS NOT NULL AND $4 < date_trunc('day', LOCALTIMESTAMP) THEN 0
+              WHEN $5 IS NULL THEN 1
+              WHEN $5 + make_interval(months => CASE coalesce($1, 0) WHEN 1 THEN 3 WHEN 2 THEN 6 WHEN 3 THEN 12 ELSE 1 END) <= LOCALTIMESTAMP THEN 1
+              ELSE 0 END
+$$;
+
+-- frmRecurringGl: every memorized entry's schedule with its client.
+CREATE OR REPLACE FUNCTION LoadRecurringSettings()
+RETURNS TABLE (SettingID integer, ClientID integer, ClientName varchar, DisplayName varchar, StartDate timestamp, EndDate timestamp,
+  Frequency integer, PostingDay integer, RecGLCategoryID integer, EndType integer, LastUsed timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT s.SettingID, s.ClientID, c.ClientName, s.DisplayName, s.StartDate, s.EndDate, s.Frequency, s.PostingDay, s.RecGLCategoryID, s.EndType, s.LastUsed
+  FROM RecurringGLSettings s JOIN Clients c ON c.ClientID = s.ClientID WHERE NOT s.IsDeleted ORDER BY c.ClientName, s.DisplayName
+$$;
+
+-- frmRecurringGl: flags a memorized entry and its lines deleted.
+CREATE OR REPLACE FUNCTION DeleteRecurringEntry(SettingID integer) RETURNS void LANGUAGE sql AS $$
+  UPDATE RecurringGLSettings s SET IsDeleted = true, LastModified = LOCALTIMESTAMP WHERE s.SettingID = $1;
+  UPDATE RecurringGLEntries e SET IsDeleted = true, LastModified = LOCALTIMESTAMP WHERE e.SettingID = $1;
+$$;
+
+-- frmCostCenters: how many GL lines use a cost center (a used one can't be deleted).
+CREATE OR REPLACE FUNCTION GetCCUsageCount(CostCenterID integer) RETURNS integer
+LANGUAGE sql STABLE AS $$
+  SELECT count(*)::int FROM GeneralLedger g WHERE g.CostCenterID = $1 AND NOT g.IsDeleted
+$$;
+
+-- frmCostCenters: flags a cost center deleted.
+CREATE OR REPLACE FUNCTION DeleteCostCenter(CostCenterID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE CostCenters c SET IsDeleted = true, LastModified = LOCALTIMESTAMP, ModifiedBy = $2 WHERE c.CostCenterID = $1
+$$;
+
+-- Posting codes: how many AR transactions were posted with a posting code.
+CREATE OR REPLACE FUNCTION GetPostingCodeUsageCount(PostingCodeID integer) RETURNS integer
+LANGUAGE sql STABLE AS $$
+  SELECT count(*)::int FROM ARTransactions t WHERE t.PostingCodeID = $1 AND NOT t.IsDeleted
+$$;
+
+-- Posting codes: flags a posting code deleted.
+CREATE OR REPLACE FUNCTION DeletePostingCode(PostingCodeID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE PostingCodes p SET IsDeleted = true, LastModified = LOCALTIMESTAMP, ModifiedBy = $2 WHERE p.PostingCodeID = $1
+$$;
+
+-- Bank reconciliation: the bank account's GL lines not reconciled yet (Debit: deposits, else checks).
+CREATE OR REPLACE FUNCTION LoadUnReconciledTransactions(AccountID integer)
+RETURNS TABLE (GLID integer, TransactionID integer, PostingDate timestamp, GLPostingDate timestamp, CheckNumber varchar, PayeeID integer,
+  Debit boolean, Amount numeric, DepositID integer, Description varchar, LineItemDescription varchar, PostingCode varchar, Voided boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT g.GLID, g.TransactionID, g.PostingDate, g.PostingDate, NULL::varchar, 0, g.Debit, g.Amount, 0, g.Description,
+    g.LongDescription::varchar, NULL::varchar, false
+  FROM GeneralLedger g WHERE g.AccountID = $1 AND NOT g.Reconciled AND NOT g.IsDeleted ORDER BY g.PostingDate, g.GLID
+$$;
+
+-- Bank reconciliation: the balance of the account's reconciled GL lines (deposits less checks).
+CREATE OR REPLACE FUNCTION GetReconciledBalance(AccountID integer, OUT ReconciledBalance numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END), 0)
+  FROM GeneralLedger g WHERE g.AccountID = $1 AND g.Reconciled AND NOT g.IsDeleted
+$$;
+
+-- Bank reconciliation: the book balance of the account at the statement date.
+CREATE OR REPLACE FUNCTION GetCurrentStatementBalance(AccountID integer, StatementDate timestamp, OUT CurrentBalance numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END), 0)
+  FROM GeneralLedger g WHERE g.AccountID = $1 AND g.PostingDate <= $2 AND NOT g.IsDeleted
+$$;
+
+-- Bank reconciliation: the account's latest reconciliation.
+CREATE OR REPLACE FUNCTION GetLastAccountReconciliation(AccountID integer)
+RETURNS TABLE (ReconciliationID integer, ReconciliationDate timestamp, InterestGLAccountID integer, BankFeeGLAccountID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT r.ReconciliationID, r.ReconciliationDate, r.InterestGLAccountID, r.BankFeeGLAccountID
+  FROM Reconciliations r WHERE r.AccountID = $1 AND NOT r.IsDeleted ORDER BY r.ReconciliationDate DESC, r.ReconciliationID DESC LIMIT 1
+$$;
+
+-- Bank reconciliation: saves a reconciliation; the form then marks its GL lines with the new id.
+CREATE OR REPLACE FUNCTION SaveReconcilation(BankID integer, AccountID integer, ClientID integer, ReconciliationDate timestamp,
+  InterestGLAccountID integer, BankFeeGLAccountID integer, UserID integer, OUT ReconciledID integer)
+LANGUAGE sql AS $$
+  INSERT INTO Reconciliations (BankID, AccountID, ClientID, ReconciliationDate, InterestGLAccountID, BankFeeGLAccountID, CreatedBy)
+  VALUES ($1, $2, $3, $4, $5, $6, $7) RETURNING ReconciliationID
+$$;
+
+-- Bank reconciliation: the GL lines a reconciliation cleared, grouped by transaction.
+CREATE OR REPLACE FUNCTION LoadReconciliationTransactions(ReconciliationID integer)
+RETURNS TABLE (GLID integer, TransactionID integer, ClientID integer, AccountID integer, PostingDate timestamp, Source integer, Debit boolean,
+  Amount numeric, CostCenterID integer, Description varchar, LongDescription text, Reconciled boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT g.GLID, g.TransactionID, g.ClientID, g.AccountID, g.PostingDate, g.Source, g.Debit, g.Amount, g.CostCenterID, g.Description,
+    g.LongDescription, g.Reconciled
+  FROM GeneralLedger g WHERE g.ReconciledID = $1 AND NOT g.IsDeleted ORDER BY g.TransactionID, g.GLID
+$$;
+
+-- Bank reconciliation: undoes the last reconciliation (its GL lines are open again, and it is flagged deleted).
+CREATE OR REPLACE FUNCTION RollbackReconciliation(ReconciliationID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE GeneralLedger g SET Reconciled = false, ReconciledID = 0, LastModified = LOCALTIMESTAMP, ModifiedBy = $2 WHERE g.ReconciledID = $1;
+  UPDATE AutoRecItems a SET Reconciled = false, GLID = 0 WHERE a.GLID > 0 AND NOT EXISTS (SELECT 1 FROM GeneralLedger g WHERE g.GLID = a.GLID AND g.Reconciled);
+  UPDATE Reconciliations r SET IsDeleted = true, LastModified = LOCALTIMESTAMP, ModifiedBy = $2 WHERE r.ReconciliationID = $1;
+$$;
+
+-- Bank reconciliation: the bank's cleared items for the account that are not reconciled yet.
+CREATE OR REPLACE FUNCTION LoadAutoRecItems(AccountID integer)
+RETURNS TABLE (AutoRecItemID integer, AccountID integer, ItemType integer, RefID integer, RefType integer, RefNumber varchar, CheckNumber varchar,
+  CheckAmount numeric, Description varchar, ClearedDate timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AutoRecItemID, a.AccountID, a.ItemType, a.RefID, a.RefType, a.RefNumber, a.CheckNumber, a.CheckAmount, a.Description, a.ClearedDate
+  FROM AutoRecItems a WHERE a.AccountID = $1 AND NOT a.Reconciled AND NOT a.IsDeleted ORDER BY a.ClearedDate, a.AutoRecItemID
+$$;
+
+-- frmReconciliationPopup: drops a cleared item.
+CREATE OR REPLACE FUNCTION DeleteAutoRecItem(AutoRecItemID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$ UPDATE AutoRecItems a SET IsDeleted = true, LastModified = LOCALTIMESTAMP, ModifiedBy = $2 WHERE a.AutoRecItemID = $1 $$;
+
+-- Bank reconciliation: the interest and bank fees among the bank's cleared items for the account in the
+-- statement's period.
+CREATE OR REPLACE FUNCTION GetAutoRecInterestAndFeesForAccountID(AccountID integer, StartDate timestamp, EndDate timestamp,
+  OUT TotalInterest numeric, OUT TotalFees numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(sum(a.CheckAmount) FILTER (WHERE a.IsInterest), 0), coalesce(sum(a.CheckAmount) FILTER (WHERE a.IsFee), 0)
+  FROM AutoRecItems a WHERE a.AccountID = $1 AND a.ClearedDate >= $2 AND a.ClearedDate < $3 + interval '1 day' AND NOT a.IsDeleted
+$$;
+
+-- frmSelectBudget: the budgets of the clients the employee is assigned to (all clients when the
+-- employee has no division assignment), newest year first.
+CREATE OR REPLACE FUNCTION LoadAllBudgets(UserID integer)
+RETURNS TABLE (BudgetID integer, ClientID integer, ClientName varchar, Year integer, Name varchar, Note text, Locked boolean, Approved boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT b.BudgetID, b.ClientID, c.ClientName, b.Year, b.Name, b.Note, b.Locked, b.Approved
+  FROM Budgets b JOIN Clients c ON c.ClientID = b.ClientID
+  WHERE NOT b.IsDeleted AND (NOT EXISTS (SELECT 1 FROM DivisionEmployeeAssignments d WHERE d.EmployeeID = $1)
+    OR c.DivisionID = 0 OR c.DivisionID IN (SELECT d.DivisionID FROM DivisionEmployeeAssignments d WHERE d.EmployeeID = $1))
+  ORDER BY c.ClientName, b.Year DESC
+$$;
+
+-- frmBudgeting: one budget.
+CREATE OR REPLACE FUNCTION LoadBudget(BudgetID integer)
+RETURNS TABLE (BudgetID integer, ClientID integer, Year integer, Name varchar, Note text, Locked boolean, Approved boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT b.BudgetID, b.ClientID, b.Year, b.Name, b.Note, b.Locked, b.Approved FROM Budgets b WHERE b.BudgetID = $1
+$$;
+
+-- frmBudgeting: flags a budget deleted.
+CREATE OR REPLACE FUNCTION DeleteBudget(BudgetID integer) RETURNS void
+LANGUAGE sql AS $$ UPDATE Budgets b SET IsDeleted = true WHERE b.BudgetID = $1 $$;
+
+-- frmBudgeting: the client's accounts as budget rows: "number - name", category, and whether each is
+-- an income or an expense account.
+CREATE OR REPLACE FUNCTION LoadChartOfAccountsShortBudgets(ClientID integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, DisplayName varchar, CategoryID integer, CategoryName varchar,
+  AccountType varchar, IsIncomeAccount boolean, IsExpenseAccount boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.AccountNumber, a.AccountName,
+    (a.AccountNumber || CASE WHEN coalesce(a.AccountNumber, '') = '' OR coalesce(a.AccountName, '') = '' THEN '' ELSE ' - ' END || coalesce(a.AccountName, ''))::varchar,
+    a.AcctCategoryID, c.CategoryName, t.AccountType,
+    coalesce(lower(t.AccountType) LIKE '%income%', false), coalesce(lower(t.AccountType) LIKE '%expense%', false)
+  FROM Accounts a LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+  LEFT JOIN AccountCategories c ON c.AcctCategoryID = a.AcctCategoryID
+  WHERE a.ClientID = $1 AND NOT a.IsDeleted AND NOT a.Inactive ORDER BY a.AccountNumber
+$$;
+
+-- frmBudgetFromActuals: the client's actual activity in a period for each account and cost center,
+-- as BudgetAmount (credits less debits; the form turns debit-positive accounts' amounts around) with
+-- the account type's side.
+CREATE OR REPLACE FUNCTION CalculateBudgetAmount(ClientID integer, StartDate timestamp, EndDate timestamp)
+RETURNS TABLE (AccountID integer, CostCenterID integer, AccountType varchar, DebitPositive boolean, BudgetAmount numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, g.CostCenterID, t.AccountType, coalesce(t.DebitPositive, true),
+    sum(CASE WHEN g.Debit THEN -g.Amount ELSE g.Amount END)
+  FROM GeneralLedger g JOIN Accounts a ON a.AccountID = g.AccountID LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+  WHERE g.ClientID = $1 AND g.PostingDate >= $2 AND g.PostingDate <= $3 AND NOT g.IsDeleted
+  GROUP BY a.AccountID, g.CostCenterID, t.AccountType, t.DebitPositive
+  ORDER BY a.AccountID, g.CostCenterID
+$$;
+
+-- Batch viewer: the kinds of batches.
+CREATE OR REPLACE FUNCTION LoadBatchTypes() RETURNS SETOF BatchTypes
+LANGUAGE sql STABLE AS $$ SELECT * FROM BatchTypes ORDER BY BatchType $$;
+
+-- Batch viewer: one batch with its type.
+CREATE OR REPLACE FUNCTION GetBatchFromID(BatchID integer)
+RETURNS TABLE (BatchID integer, BatchTypeID integer, BatchType varchar, BatchDate timestamp, BatchDescription varchar, SupportingText text, ClientID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT b.BatchID, b.BatchTypeID, coalesce(t.BatchType, ''), b.BatchDate, b.BatchDescription, b.SupportingText, b.ClientID
+  FROM Batch b LEFT JOIN BatchTypes t ON t.BatchTypeID = b.BatchTypeID WHERE b.BatchID = $1
+$$;
+
+-- Batch viewer: the batches at a level of the tree (0 the company, 1 a division, 2 a client), of a
+-- type (0 all) and, for a date choice other than 0, between the dates; newest first.
+CREATE OR REPLACE FUNCTION LoadBatchJobs(Level integer, ID integer, BatchTypeID integer, DateType integer, StartDate timestamp, EndDate timestamp, AllowCorporate integer)
+RETURNS TABLE (BatchID integer, BatchTypeID integer, BatchType varchar, BatchDate timestamp, BatchDescription varchar, SupportingText text, ClientID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT b.BatchID, b.BatchTypeID, coalesce(t.BatchType, ''), b.BatchDate, b.BatchDescription, b.SupportingText, b.ClientID
+  FROM Batch b LEFT JOIN BatchTypes t ON t.BatchTypeID = b.BatchTypeID LEFT JOIN Clients c ON c.ClientID = b.ClientID
+  WHERE ($1 = 0 OR ($1 = 1 AND c.DivisionID = $2) OR ($1 = 2 AND b.ClientID = $2))
+    AND ($3 = 0 OR b.BatchTypeID = $3)
+    AND ($4 = 0 OR (b.BatchDate >= $5 AND b.BatchDate < $6 + interval '1 day'))
+  ORDER BY b.BatchDate DESC, b.BatchID DESC
+$$;
+
+-- Batch viewer: the AR transactions of a batch, with the client, the home's account number and its
+-- first owner's name.
+CREATE OR REPLACE FUNCTION LoadBatchDetails(BatchID integer, BatchTypeID integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, ClientName varchar, UnitAccountID integer, GroupID integer, AccountNumber varchar,
+  DisplayName varchar, LastName1 varchar, TAcctID integer, PostingCodeID integer, PostingDate timestamp, Amount numeric,
+  AppliedAmount numeric, Description varchar, SupportingText text, ARBasis integer, GLTransactionID integer, PaymentType integer,
+  RefNumber varchar, Source integer, BatchID integer, SplitLinkID integer, Reversed boolean, ReversalID integer, ShowReversal boolean,
+  PartialReversalID integer, PartialCreditReversal boolean, ChangedID integer, ACH boolean, ACHDefID integer, Refund boolean,
+  RefundInvoiceID integer, CCID integer, CostCenterID integer, DelinquencyID integer, InDispute boolean, IsInterest boolean, InterestApplied boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT t.ARTransactionID, t.ClientID, c.ClientName, t.UnitAccountID, ua.GroupID, ua.AccountNumber,
+    (SELECT (k.FirstName || ' ' || k.LastName)::varchar FROM LinkContactToUnitAccount l JOIN Contacts k ON k.ContactID = l.ContactID
+      WHERE l.UnitAccountID = t.UnitAccountID AND NOT l.IsDeleted ORDER BY l.IsOwner DESC, l.ContactID LIMIT 1),
+    (SELECT k.LastName FROM LinkContactToUnitAccount l JOIN Contacts k ON k.ContactID = l.ContactID
+      WHERE l.UnitAccountID = t.UnitAccountID AND NOT l.IsDeleted ORDER BY l.IsOwner DESC, l.ContactID LIMIT 1),
+    t.TAcctID, t.PostingCodeID, t.PostingDate, t.Amount, 0::numeric, t.Description, t.SupportingText, t.ARBasis, t.GLTransactionID,
+    t.PaymentType, t.RefNumber, t.Source, t.BatchID, t.SplitLinkID, t.Reversed, t.ReversalID, t.ShowReversal, t.PartialReversalID,
+    t.PartiallyReversed, t.ChangedID, t.ACH, t.ACHDefID, t.Refund, t.RefundInvoiceID, t.CCID, 0, t.DelinquencyID, t.InDispute,
+    t.IsInterest, t.InterestApplied
+  FROM ARTransactions t JOIN Clients c ON c.ClientID = t.ClientID LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID
+  WHERE t.BatchID = $1 AND NOT t.IsDeleted ORDER BY ua.AccountNumber, t.ARTransactionID
+$$;
+
+-- Batch hierarchy: the clients at the top of the company (DivisionID 0) or of a division, with how
+-- many clients hang under each.
+CREATE OR REPLACE FUNCTION LoadClientsBatch(UserID integer, DivisionID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, ClientCode varchar, DivisionID integer, ParentID integer, ParentType integer, Children integer)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName, c.ClientCode, c.DivisionID, c.ParentID, c.ParentType,
+    (SELECT count(*)::int FROM Clients k WHERE k.ParentID = c.ClientID AND k.ParentType = 1 AND NOT k.IsDeleted)
+  FROM Clients c WHERE NOT c.IsDeleted AND c.ParentType <> 1 AND ($2 = 0 OR c.DivisionID = $2) ORDER BY c.ClientName
+$$;
+
+-- Batch hierarchy: the clients under a parent (a client of the given object type and id).
+CREATE OR REPLACE FUNCTION LoadChildClientsBatch(ParentType integer, ParentID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, ClientCode varchar, DivisionID integer, ParentID integer, ParentType integer, Children integer)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName, c.ClientCode, c.DivisionID, c.ParentID, c.ParentType,
+    (SELECT count(*)::int FROM Clients k WHERE k.ParentID = c.ClientID AND k.ParentType = 1 AND NOT k.IsDeleted)
+  FROM Clients c WHERE NOT c.IsDeleted AND c.ParentID = $2 AND c.ParentType = $1 ORDER BY c.ClientName
+$$;
+
+-- Batch viewer, on opening: batches saved without a client take the client of their transactions.
+CREATE OR REPLACE FUNCTION UpdateBatchClient() RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Batch b SET ClientID = t.ClientID FROM (SELECT DISTINCT ON (BatchID) BatchID, ClientID FROM ARTransactions WHERE BatchID > 0) t
+  WHERE b.BatchID = t.BatchID AND b.ClientID = 0
+$$;
+
+-- frmClientClosing: each client's closing day and its last AR, AP and GL closing dates.
+CREATE OR REPLACE FUNCTION LoadClientClosingSettings(UserID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, ClientClosingDay integer, ARClosingDate timestamp, APClosingDate timestamp, GLClosingDate timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName, c.ClientClosingDay,
+    (SELECT max(k.ClosingDate) FROM ClientClosings k WHERE k.ClientID = c.ClientID AND k.ClosingType = 0 AND NOT k.IsDeleted),
+    (SELECT max(k.ClosingDate) FROM ClientClosings k WHERE k.ClientID = c.ClientID AND k.ClosingType = 1 AND NOT k.IsDeleted),
+    (SELECT max(k.ClosingDate) FROM ClientClosings k WHERE k.ClientID = c.ClientID AND k.ClosingType = 2 AND NOT k.IsDeleted)
+  FROM Clients c WHERE NOT c.IsDeleted AND NOT c.InActive ORDER BY c.ClientName
+$$;
+
+-- ClientClosingDetail.Save: closes a period of one type for a client.
+CREATE OR REPLACE FUNCTION SaveClientClosing(ClientID integer, ClosingType integer, ClosingDate timestamp, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO ClientClosings (ClientID, ClosingType, ClosingDate, CreatedBy) VALUES ($1, $2, $3, $4)
+$$;
+
+-- frmReopenPeriods: reopens the closing of a type at the given date, so the one before it is the last again.
+CREATE OR REPLACE FUNCTION RollbackClosing(ClientID integer, ClosingType integer, ClosingDate timestamp) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE ClientClosings k SET IsDeleted = true WHERE k.ClientID = $1 AND k.ClosingType = $2 AND k.ClosingDate = $3 AND NOT k.IsDeleted
+$$;
+
+-- BankTransfer.Save: records whether a transfer's GL transaction is to be, or was, sent to the bank.
+CREATE OR REPLACE FUNCTION WriteBankTransfer(GLTransactionID integer, PostToBank boolean, PostedToBank boolean, UserID integer) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE BankTransfers b SET PostToBank = $2, PostedToBank = $3, LastModified = LOCALTIMESTAMP, ModifiedBy = $4 WHERE b.GLTransactionID = $1;
+  IF NOT FOUND THEN
+    INSERT INTO BankTransfers (GLTransactionID, PostToBank, PostedToBank, CreatedBy) VALUES ($1, $2, $3, $4);
+  END IF;
+END $$;
+
+-- GL viewer: changes the descriptions of a GL line (or, with GLID 0, of every line of the transaction).
+CREATE OR REPLACE FUNCTION UpdateGLItemDescription(TransactionID integer, GLID integer, Description varchar, LongDescription text, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE GeneralLedger g SET Description = $3, LongDescription = $4, LastModified = LOCALTIMESTAMP, ModifiedBy = $5
+  WHERE g.TransactionID = $1 AND ($2 <= 0 OR g.GLID = $2)
+$$;
+
+-- frmReserveAssetManagement: the client's assets with their type's name, the linked GL account
+-- ("number - name") and the linked home's unit or lot number and address.
+CREATE OR REPLACE FUNCTION LoadAssets(ClientID integer)
+RETURNS TABLE (ID integer, ClientID integer, AssetType integer, PrimaryAssetType integer, AssetFieldType integer, AssetName varchar,
+  BankingBeginDate timestamp, BankingMatureDate timestamp, BankingGLAccountLinkID integer, BankingInterestRate numeric, Notes text,
+  Description text, ReserveReplacementCost numeric, ReserveLifespan varchar, ReserveRemainingTime varchar, ReserveExpiration timestamp,
+  ReserveAllocation numeric, ReserveAllocationType integer, BillableAmountToBill numeric, BillableLinkToUnit integer, MaterialQuantity integer,
+  IsDeleted boolean, AssetTypeName varchar, DisplayName varchar, UnitNumber varchar, LotNumber integer, Address1 varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.ID, a.ClientID, a.AssetType, a.PrimaryAssetType, a.AssetFieldType, a.AssetName, a.BankingBeginDate, a.BankingMatureDate,
+    a.BankingGLAccountLinkID, a.BankingInterestRate, a.Notes, a.Description, a.ReserveReplacementCost, a.ReserveLifespan,
+    a.ReserveRemainingTime, a.ReserveExpiration, a.ReserveAllocation, a.ReserveAllocationType, a.BillableAmountToBill,
+    a.BillableLinkToUnit, a.MaterialQuantity, a.IsDeleted, t.AssetTypeName,
+    CASE WHEN g.AccountID IS NULL THEN NULL ELSE (g.AccountNumber || ' - ' || coalesce(g.AccountName, ''))::varchar END,
+    u.UnitNumber, u.LotNumber, u.Address1
+  FROM Assets a LEFT JOIN AssetTypes t ON t.ID = a.AssetType
+  LEFT JOIN Accounts g ON g.AccountID = a.BankingGLAccountLinkID AND a.BankingGLAccountLinkID > 0
+  LEFT JOIN Units u ON u.UnitID = a.BillableLinkToUnit AND a.BillableLinkToUnit > 0
+  WHERE a.ClientID = $1 AND NOT a.IsDeleted ORDER BY a.PrimaryAssetType, a.AssetName
+$$;
+
+-- Asset.Save: inserts (ID 0) or updates an asset; the id comes back in NewID.
+CREATE OR REPLACE FUNCTION SaveAsset(ID integer, ClientID integer, AssetType integer, PrimaryAssetType integer, AssetFieldType integer,
+  AssetName varchar, BankingBeginDate timestamp, BankingMatureDate timestamp, BankingGLAccountLinkID integer, BankingInterestRate numeric,
+  Notes text, Description text, ReserveReplacementCost numeric, ReserveLifespan varchar, ReserveRemainingTime varchar,
+  ReserveExpiration timestamp, ReserveAllocation numeric, ReserveAllocationType integer, BillableAmountToBill numeric,
+  BillableLinkToUnit integer, MaterialQuantity integer, IsDeleted boolean, UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF $1 > 0 THEN
+    UPDATE Assets a SET ClientID = $2, AssetType = $3, PrimaryAssetType = $4, AssetFieldType = $5, AssetName = $6, BankingBeginDate = $7,
+      BankingMatureDate = $8, BankingGLAccountLinkID = $9, BankingInterestRate = $10, Notes = $11, Description = $12,
+      ReserveReplacementCost = $13, ReserveLifespan = $14, ReserveRemainingTime = $15, ReserveExpiration = $16, ReserveAllocation = $17,
+      ReserveAllocationType = $18, BillableAmountToBill = $19, BillableLinkToUnit = $20, MaterialQuantity = $21, IsDeleted = $22,
+      LastModified = LOCALTIMESTAMP, ModifiedBy = $23
+    WHERE a.ID = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO Assets (ClientID, AssetType, PrimaryAssetType, AssetFieldType, AssetName, BankingBeginDate, BankingMatureDate,
+      BankingGLAccountLinkID, BankingInterestRate, Notes, Description, ReserveReplacementCost, ReserveLifespan, ReserveRemainingTime,
+      ReserveExpiration, ReserveAllocation, ReserveAllocationType, BillableAmountToBill, BillableLinkToUnit, MaterialQuantity, IsDeleted, CreatedBy)
+    VALUES ($2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, $14, $15, $16, $17, $18, $19, $20, $21, $22, $23)
+    RETURNING Assets.ID INTO NewID;
+  END IF;
+END $$;
+
+-- frmAssetEntry: the asset types of a primary type.
+CREATE OR REPLACE FUNCTION LoadAssetTypes(AssetPrimaryType integer)
+RETURNS TABLE (ID integer, AssetTypeName varchar, AssetPrimaryType integer)
+LANGUAGE sql STABLE AS $$
+  SELECT t.ID, t.AssetTypeName, t.AssetPrimaryType FROM AssetTypes t WHERE t.AssetPrimaryType = $1 AND NOT t.IsDeleted ORDER BY t.AssetTypeName
+$$;
+
+-- frmAssetEntry: the fields of the asset types of a primary type.
+CREATE OR REPLACE FUNCTION LoadAssetTypeFields(AssetPrimaryType integer) RETURNS SETOF AssetTypeFields
+LANGUAGE sql STABLE AS $$ SELECT * FROM AssetTypeFields f WHERE f.AssetPrimaryType = $1 ORDER BY f.ParentAssetTypeID, f.ID $$;
+
+-- PrimaryAssetType.Save: inserts (ID 0 or less) or updates an asset type; the id comes back in NewID.
+CREATE OR REPLACE FUNCTION SaveAssetType(ID integer, AssetTypeName varchar, AssetPrimaryType integer, IsDeleted boolean, UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF $1 > 0 THEN
+    UPDATE AssetTypes t SET AssetTypeName = $2, AssetPrimaryType = $3, IsDeleted = $4, LastModified = LOCALTIMESTAMP, ModifiedBy = $5 WHERE t.ID = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO AssetTypes (AssetTypeName, AssetPrimaryType, IsDeleted, CreatedBy) VALUES ($2, $3, $4, $5) RETURNING AssetTypes.ID INTO NewID;
+  END IF;
+END $$;
+
+-- AssetField.Save: inserts (ID 0 or less) or updates a field of an asset type; the id comes back in NewID.
+CREATE OR REPLACE FUNCTION SaveAssetTypeField(ID integer, AssetFieldType integer, AssetPrimaryType integer, DisplayName varchar, Display boolean,
+  ParentAssetTypeID integer, UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF $1 > 0 THEN
+    UPDATE AssetTypeFields f SET AssetFieldType = $2, AssetPrimaryType = $3, DisplayName = $4, Display = $5, ParentAssetTypeID = $6,
+      LastModified = LOCALTIMESTAMP, ModifiedBy = $7 WHERE f.ID = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO AssetTypeFields (AssetFieldType, AssetPrimaryType, DisplayName, Display, ParentAssetTypeID, CreatedBy)
+    VALUES ($2, $3, $4, $5, $6, $7) RETURNING AssetTypeFields.ID INTO NewID;
+  END IF;
+END $$;
+
+-- frmAssetEntry: the client's homes for linking a billable asset.
+CREATE OR REPLACE FUNCTION LoadDisplayUnits(ClientID integer)
+RETURNS TABLE (UnitID integer, UnitNumber varchar, LotNumber integer, Address1 varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT u.UnitID, u.UnitNumber, u.LotNumber, u.Address1 FROM Units u WHERE u.ClientID = $1 AND NOT u.IsDeleted ORDER BY u.LotNumber, u.UnitNumber
+$$;
+
+-- Chart of accounts import: copies the source client's accounts (0: the master chart; AccountIDs, a
+-- comma list, narrows them) into the target client. The target's accounts with no GL lines and on no
+-- invoice line are first flagged deleted (ModifiedBy -2000, as the form's wrapper reads them back);
+-- a source account whose number the target still holds is skipped. With ImportPostingCodes, the
+-- source's posting codes come too, their GL accounts matched by number.
+CREATE OR REPLACE FUNCTION ImportFromMasterChartOfAccounts(SourceClientID integer, TargetClientID integer, ImportPostingCodes integer,
+  Overwrite integer, AccountIDs varchar) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE Accounts a SET IsDeleted = true, LastModified = LOCALTIMESTAMP, ModifiedBy = -2000
+  WHERE a.ClientID = $2 AND NOT a.IsDeleted AND coalesce($4, 1) <> 0
+    AND NOT EXISTS (SELECT 1 FROM GeneralLedger g WHERE g.AccountID = a.AccountID AND NOT g.IsDeleted)
+    AND NOT EXISTS (SELECT 1 FROM InvoiceLineItems l WHERE l.ExpenseGLAccountID = a.AccountID);
+  INSERT INTO Accounts (ClientID, AccountNumber, AccountName, AccountTypeID, AcctCategoryID, DisplayOrder, Description, Reserve, Inactive, CreatedBy)
+  SELECT $2, s.AccountNumber, s.AccountName, s.AccountTypeID, s.AcctCategoryID, s.DisplayOrder, s.Description, s.Reserve, s.Inactive, -2000
+  FROM Accounts s
+  WHERE s.ClientID = $1 AND NOT s.IsDeleted AND NOT s.IsBankLink
+    AND (coalesce($5, '') = '' OR s.AccountID::text = ANY (string_to_array(replace($5, ' ', ''), ',')))
+    AND NOT EXISTS (SELECT 1 FROM Accounts t WHERE t.ClientID = $2 AND t.AccountNumber = s.AccountNumber AND NOT t.IsDeleted)
+  ORDER BY s.AccountNumber;
+  IF coalesce($3, 0) <> 0 THEN
+    INSERT INTO PostingCodes (ClientID, PostingCode, LineItemDescription, DescriptionOfUse, Type, DebitGLAcctID, CreditGLAcctID, Precedence,
+      ApplicationPrecedence, AutoApplyFlag, ACHFlag, LockBoxFlag, LockboxCode, CreatedBy)
+    SELECT $2, p.PostingCode, p.LineItemDescription, p.DescriptionOfUse, p.Type,
+      coalesce((SELECT t.AccountID FROM Accounts d JOIN Accounts t ON t.AccountNumber = d.AccountNumber AND t.ClientID = $2 AND NOT t.IsDeleted WHERE d.AccountID = p.DebitGLAcctID LIMIT 1), 0),
+      coalesce((SELECT t.AccountID FROM Accounts d JOIN Accounts t ON t.AccountNumber = d.AccountNumber AND t.ClientID = $2 AND NOT t.IsDeleted WHERE d.AccountID = p.CreditGLAcctID LIMIT 1), 0),
+      p.Precedence, p.ApplicationPrecedence, p.AutoApplyFlag, p.ACHFlag, p.LockBoxFlag, p.LockboxCode, -2000
+    FROM PostingCodes p
+    WHERE p.ClientID = $1 AND NOT p.IsDeleted
+      AND NOT EXISTS (SELECT 1 FROM PostingCodes q WHERE q.ClientID = $2 AND q.PostingCode = p.PostingCode AND NOT q.IsDeleted);
+  END IF;
+END $$;
