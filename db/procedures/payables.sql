@@ -311,3 +311,260 @@ $$;
 -- frmInvoiceViewer (approve, new AP process): the same arguments as ApproveInvoice.
 CREATE OR REPLACE FUNCTION AP_ApproveInvoiceFromViewer(Level integer, InvoiceID integer, ClientID integer, ApprovalDate timestamp, FinalApproval integer, UserID integer) RETURNS void
 LANGUAGE sql AS $$ SELECT ApproveInvoice($1, $2, $3, $4, $5, $6) $$;
+
+-- ===== Paying invoices, printing checks, the payment viewer =====
+
+-- A payment as Payment(dr) and the payment viewer read it, with its association, account and
+-- (for one invoice) the invoice it pays.
+CREATE OR REPLACE FUNCTION ap_paymentrows(PaymentID integer, InvoiceID integer) RETURNS TABLE (
+  PaymentID integer, ClientID integer, ClientName varchar, PaymentGLAccountID integer, AccountID integer, AccountNumber varchar, AccountName varchar,
+  BankAccountNumber varchar, PaymentCCID integer, CostCenterName varchar, PayeeName varchar, PayeeType integer, PayeeID integer, PaymentType integer,
+  CheckNumber bigint, CheckNumberSeries integer, Amount numeric, PaymentDate timestamp, Memo varchar, PayeeAddress varchar,
+  Address1 varchar, Address2 varchar, City varchar, State varchar, Zip varchar, Country varchar,
+  Printed boolean, GLTransactionID integer, APBasis integer, ARBasis integer, Voided boolean, VoidDate timestamp, VoidReason varchar, BatchID integer,
+  Manual boolean, FromAPI boolean, AcceptedAPI boolean, StopPayment boolean, StopPaymentBy integer, StopPaymentDate timestamp, StopPaymentReason varchar,
+  Reconciled boolean, InvoiceID integer, InvoiceNumber varchar, ILICostCenterID integer, ILIDescription varchar, PostingCodeID integer, TAcctID integer,
+  MCBClientID integer, State_ integer, ELMENIATransactionID varchar, AvidPaymentId varchar, IsAvidFinalState boolean, BatchPaymentStatus integer,
+  SubmissionDate timestamp, SubmissionDateOffset integer, VendorCode varchar, Description varchar, PostedDate timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT p.PaymentID, p.ClientID, c.ClientName, p.PaymentGLAccountID, p.PaymentGLAccountID, a.AccountNumber, a.AccountName,
+    a.BankAccountNumber, p.PaymentCCID, cc.CostCenterName, p.PayeeName, p.PayeeType, p.PayeeID, p.PaymentType,
+    p.CheckNumber, p.CheckNumberSeries, p.Amount, p.PaymentDate, p.Memo, p.PayeeAddress,
+    pa.Address1, pa.Address2, pa.City, pa.State, pa.Zip, pa.Country,
+    p.Printed, p.GLTransactionID, p.APBasis, p.APBasis, p.Voided, p.VoidDate, p.VoidReason, p.BatchID,
+    p.Manual, p.FromAPI, p.AcceptedAPI, p.StopPayment, p.StopPaymentBy, p.StopPaymentDate, p.StopPaymentReason,
+    p.Reconciled, li.InvoiceID, li.InvoiceNumber, li.CostCenterID, li.Description, li.PostingCodeID, 0,
+    0, 0, NULL::varchar, NULL::varchar, false, 0,
+    NULL::timestamp, 0, v.VendorCode, p.Memo, p.PaymentDate
+  FROM Payments p
+  LEFT JOIN Clients c ON c.ClientID = p.ClientID
+  LEFT JOIN Accounts a ON a.AccountID = p.PaymentGLAccountID
+  LEFT JOIN CostCenters cc ON cc.CostCenterID = p.PaymentCCID
+  LEFT JOIN Vendors v ON p.PayeeType = 14 AND v.VendorID = p.PayeeID
+  LEFT JOIN LATERAL (SELECT * FROM GetPayeeAddress(p.PayeeType, p.PayeeID) LIMIT 1) pa ON true
+  LEFT JOIN LATERAL (SELECT i.InvoiceID, i.InvoiceNumber, l.CostCenterID, l.Description, l.PostingCodeID
+                     FROM LinkInvoiceToPayment k JOIN Invoices i ON i.InvoiceID = k.InvoiceID
+                     LEFT JOIN InvoiceLineItems l ON l.InvoiceID = i.InvoiceID AND NOT l.IsDeleted
+                     WHERE k.PaymentID = p.PaymentID AND NOT k.IsDeleted AND ($2 IS NULL OR k.InvoiceID = $2)
+                     ORDER BY i.InvoiceID, l.LineItemID LIMIT 1) li ON true
+  WHERE ($1 IS NULL OR p.PaymentID = $1) AND ($2 IS NULL OR li.InvoiceID = $2) AND NOT p.IsDeleted
+$$;
+CREATE OR REPLACE VIEW APPaymentRow AS SELECT * FROM ap_paymentrows(NULL, NULL) WHERE false;
+
+-- The address checks go to: a vendor's (and its remit-to address), an other payee's, or a homeowner
+-- account's home (with its unit number).
+CREATE OR REPLACE FUNCTION GetPayeeAddress(PayeeType integer, PayeeID integer) RETURNS TABLE (PayeeName varchar, Address1 varchar, Address2 varchar,
+  City varchar, State varchar, Zip varchar, Country varchar, UnitNumber varchar, RemitAddress1 varchar, RemitAddress2 varchar, RemitCity varchar,
+  RemitState varchar, RemitZip varchar, RemitCountry varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT v.CompanyName, v.Address1, v.Address2, v.City, v.State, v.Zip, v.Country, NULL::varchar,
+    v.RemitAddress1, v.RemitAddress2, v.RemitCity, v.RemitState, v.RemitZip, v.RemitCountry
+  FROM Vendors v WHERE $1 = 14 AND v.VendorID = $2
+  UNION ALL
+  SELECT o.PayeeName, o.Address1, o.Address2, o.City, o.State, o.Zip, o.Country, NULL, NULL, NULL, NULL, NULL, NULL, NULL
+  FROM OtherPayees o WHERE $1 = 402 AND o.PayeeID = $2
+  UNION ALL
+  SELECT ap_payeename(13, ua.UnitAccountID), u.Address1, NULL, u.City, u.State, u.ZipCode, u.Country, u.UnitNumber::varchar, NULL, NULL, NULL, NULL, NULL, NULL
+  FROM UnitAccounts ua JOIN Units u ON u.UnitID = ua.UnitID WHERE $1 = 13 AND ua.UnitAccountID = $2
+$$;
+
+-- CheckPrinting, frmPayment, OldWrapper: "EXEC LoadPayee <PayeeType>, <PayeeID>" -> PayeeName and address.
+CREATE OR REPLACE FUNCTION LoadPayee(PayeeType integer, PayeeID integer) RETURNS TABLE (PayeeName varchar, Address1 varchar, Address2 varchar,
+  City varchar, State varchar, Zip varchar, Country varchar, UnitNumber varchar, RemitAddress1 varchar, RemitAddress2 varchar, RemitCity varchar,
+  RemitState varchar, RemitZip varchar, RemitCountry varchar)
+LANGUAGE sql STABLE AS $$ SELECT * FROM GetPayeeAddress($1, $2) $$;
+
+-- Payment.Save, SaveNoPost: "SavePayment" with the payment's 22 values -> NewID. A new check
+-- (not a manual one with its own number) takes the next number of its bank account's series.
+CREATE OR REPLACE FUNCTION SavePayment(PaymentID integer, ClientID integer, PaymentGLAccountID integer, PaymentCCID integer, PayeeName text,
+  PayeeType integer, PayeeID integer, PaymentType integer, CheckNumber bigint, Amount numeric, PaymentDate timestamp, Memo text,
+  PayeeAddress text, Printed boolean, GLTransactionID integer, APBasis integer, Voided boolean, BatchID integer, Manual boolean,
+  FromAPI boolean, ManualCheckNumSeries integer, UserID integer)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE id integer := $1; num bigint := coalesce($9, 0);
+BEGIN
+  IF coalesce(id, 0) <= 0 THEN
+    IF num = 0 AND NOT coalesce($19, false) THEN
+      SELECT greatest(coalesce(max(p.CheckNumber) + 1, 0), coalesce(min(a.StartingCheckNumber), 1)) INTO num
+      FROM Accounts a LEFT JOIN Payments p ON p.PaymentGLAccountID = a.AccountID AND NOT p.IsDeleted AND p.CheckNumber > 0
+      WHERE a.AccountID = $3;
+    END IF;
+    INSERT INTO Payments (ClientID, CheckNumber, CreatedBy) VALUES ($2, coalesce(num, 0), $22) RETURNING Payments.PaymentID INTO id;
+  END IF;
+  UPDATE Payments p SET ClientID = $2, PaymentGLAccountID = coalesce($3, 0), PaymentCCID = coalesce($4, 0), PayeeName = $5,
+    PayeeType = coalesce($6, 0), PayeeID = coalesce($7, 0), PaymentType = coalesce($8, 0),
+    CheckNumber = CASE WHEN coalesce($9, 0) > 0 THEN $9 ELSE p.CheckNumber END, Amount = coalesce($10, 0), PaymentDate = $11,
+    Memo = $12, PayeeAddress = $13, Printed = coalesce($14, false), GLTransactionID = coalesce($15, 0), APBasis = coalesce($16, 0),
+    Voided = coalesce($17, false), BatchID = coalesce($18, 0), Manual = coalesce($19, false), FromAPI = coalesce($20, false),
+    ManualCheckNumSeries = coalesce($21, 0), ModifiedBy = $22, LastModified = LOCALTIMESTAMP
+  WHERE p.PaymentID = id;
+  RETURN QUERY SELECT id;
+END $$;
+
+-- Payment.Save, 060: "EXEC GetPaymentCheckNumber <PaymentID>" -> the check number it was given.
+CREATE OR REPLACE FUNCTION GetPaymentCheckNumber(PaymentID integer) RETURNS TABLE (CheckNumber bigint)
+LANGUAGE sql STABLE AS $$ SELECT p.CheckNumber FROM Payments p WHERE p.PaymentID = $1 $$;
+
+-- Payment.Save (failed post), APTransaction: "EXEC ClearPayment <PaymentID>, <UserID>" voids the
+-- payment and frees what it paid.
+CREATE OR REPLACE FUNCTION ClearPayment(PaymentID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Payments SET Voided = true, VoidDate = LOCALTIMESTAMP, ModifiedBy = $2, LastModified = LOCALTIMESTAMP WHERE Payments.PaymentID = $1;
+  UPDATE AppliedPaymentsAP SET IsDeleted = true WHERE AppliedPaymentsAP.PaymentID = $1;
+  UPDATE LinkInvoiceToPayment SET IsDeleted = true WHERE LinkInvoiceToPayment.PaymentID = $1;
+$$;
+
+-- Payment.SaveInvoicePaymentLinks: "SaveInvoicePaymentLink <InvoiceID>, <PaymentID>".
+CREATE OR REPLACE FUNCTION SaveInvoicePaymentLink(InvoiceID integer, PaymentID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO LinkInvoiceToPayment (InvoiceID, PaymentID)
+  SELECT $1, $2 WHERE NOT EXISTS (SELECT 1 FROM LinkInvoiceToPayment k WHERE k.InvoiceID = $1 AND k.PaymentID = $2 AND NOT k.IsDeleted)
+$$;
+
+-- AppliedPaymentAP.Save: "SaveAppliedPaymentAP" @ID, @PaymentID, @InvoiceID, @LineItemID,
+-- @PaymentGLAccount, @CostCenterID, @Amount, @GLTransactionID, @UserID -> NewID.
+CREATE OR REPLACE FUNCTION SaveAppliedPaymentAP(ID integer, PaymentID integer, InvoiceID integer, LineItemID integer, PaymentGLAccount integer,
+  CostCenterID integer, Amount numeric, GLTransactionID integer, UserID integer) RETURNS TABLE (NewID integer)
+LANGUAGE plpgsql AS $$
+DECLARE id_ integer := $1;
+BEGIN
+  IF coalesce(id_, 0) <= 0 THEN
+    INSERT INTO AppliedPaymentsAP (PaymentID, CreatedBy) VALUES ($2, $9) RETURNING AppliedPaymentsAP.ID INTO id_;
+  END IF;
+  UPDATE AppliedPaymentsAP a SET PaymentID = $2, InvoiceID = $3, LineItemID = $4, PaymentGLAccount = coalesce($5, 0), CostCenterID = coalesce($6, 0),
+    Amount = coalesce($7, 0), GLTransactionID = coalesce($8, 0) WHERE a.ID = id_;
+  RETURN QUERY SELECT id_;
+END $$;
+
+-- frmPaymentHistory, frmInvoiceEntry, 080: "EXEC LoadPaymentsAP <InvoiceID>" -> the payments of an invoice.
+CREATE OR REPLACE FUNCTION LoadPaymentsAP(InvoiceID integer) RETURNS SETOF APPaymentRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_paymentrows(NULL, $1) ORDER BY PaymentDate, PaymentID $$;
+
+-- frmPaymentHistory, frmPayment, frmViewPayment, 060: "EXEC LoadPayment <PaymentID>" -> the payment.
+CREATE OR REPLACE FUNCTION LoadPayment(PaymentID integer) RETURNS SETOF APPaymentRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_paymentrows($1, NULL) $$;
+
+-- 060, 082: "[LoadPaymentByID]" @PaymentID -> the payment.
+CREATE OR REPLACE FUNCTION LoadPaymentByID(PaymentID integer) RETURNS SETOF APPaymentRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_paymentrows($1, NULL) $$;
+
+-- frmPaymentViewer: "EXEC LoadAllPaymentsAP <AccountID>, <all dates>, <start>, <end>, <all clients>,
+-- <ClientID>, <all accounts>, <show voids>, <UserID>" -> the payments in the range.
+CREATE OR REPLACE FUNCTION LoadAllPaymentsAP(AccountID integer, AllDates integer, StartDate timestamp, EndDate timestamp, AllClients integer,
+  ClientID integer, AllAccounts integer, ShowVoids integer, UserID integer) RETURNS SETOF APPaymentRow
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ap_paymentrows(NULL, NULL) p
+  WHERE (coalesce($2, 0) <> 0 OR p.PaymentDate BETWEEN $3 AND $4)
+    AND (coalesce($5, 0) <> 0 OR p.ClientID = $6)
+    AND (coalesce($7, 0) <> 0 OR p.PaymentGLAccountID = $1)
+    AND (coalesce($8, 0) <> 0 OR NOT p.Voided)
+  ORDER BY p.PaymentDate DESC, p.PaymentID DESC
+$$;
+
+-- frmPaymentViewerDetails, frmViewPayment, frmCDViewPayment: "EXEC LoadPaymentDetails <PaymentID>" ->
+-- what the payment paid on each line: invoice, account, cost center, description, amount.
+CREATE OR REPLACE FUNCTION LoadPaymentDetails(PaymentID integer) RETURNS TABLE (ID integer, PaymentID integer, InvoiceID integer, InvoiceNumber varchar,
+  LineItemID integer, AccountID integer, AccountName text, CostCenterID integer, CostCenterName varchar, Description varchar, Amount numeric, Applied numeric,
+  Balance numeric, VendorCode varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT ap.ID, ap.PaymentID, ap.InvoiceID, i.InvoiceNumber, ap.LineItemID, l.ExpenseGLAccountID, a.AccountNumber || ' - ' || a.AccountName,
+    ap.CostCenterID, cc.CostCenterName, l.Description, l.Amount, ap.Amount, l.Amount - ap.Amount, l.VendorCode
+  FROM AppliedPaymentsAP ap JOIN Invoices i ON i.InvoiceID = ap.InvoiceID
+  LEFT JOIN InvoiceLineItems l ON l.LineItemID = ap.LineItemID
+  LEFT JOIN Accounts a ON a.AccountID = l.ExpenseGLAccountID
+  LEFT JOIN CostCenters cc ON cc.CostCenterID = ap.CostCenterID
+  WHERE ap.PaymentID = $1 AND NOT ap.IsDeleted ORDER BY ap.InvoiceID, ap.LineItemID
+$$;
+
+-- frmPaymentViewerDetails, frmViewPayment, frmCDViewPayment: "EXEC LoadInvoicesLinkedToPayment <PaymentID>" -> its invoices.
+CREATE OR REPLACE FUNCTION LoadInvoicesLinkedToPayment(PaymentID integer) RETURNS SETOF APInvoiceRow
+LANGUAGE sql STABLE AS $$
+  SELECT r.* FROM ap_invoicerows(NULL) r WHERE r.InvoiceID IN (SELECT k.InvoiceID FROM LinkInvoiceToPayment k WHERE k.PaymentID = $1 AND NOT k.IsDeleted)
+  ORDER BY r.InvoiceID
+$$;
+
+-- frmPaymentViewerDetails (reissue): "EXEC LoadLineItemsForReissuedPayment <PaymentID>, <InvoiceID>" -> the
+-- invoice's lines the payment paid, each at what it paid.
+CREATE OR REPLACE FUNCTION LoadLineItemsForReissuedPayment(PaymentID integer, InvoiceID integer) RETURNS TABLE (LineItemID integer, InvoiceID integer,
+  VendorCodeID integer, VendorCode varchar, Description varchar, LongDescription text, ExpenseGLAccountID integer, Amount numeric, CostCenterID integer,
+  Quantity numeric, UnitOfMeasure varchar, UnitPrice numeric, Is1099Item boolean, Adjustment numeric, WorkOrderNumber varchar, PostingDate timestamp,
+  VendorCredit boolean, ManualVendorCredit boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT l.LineItemID, l.InvoiceID, l.VendorCodeID, l.VendorCode, l.Description, l.LongDescription, l.ExpenseGLAccountID, ap.Amount, l.CostCenterID,
+    l.Quantity, l.UnitOfMeasure, l.UnitPrice, l.Is1099Item, l.Adjustment, l.WorkOrderNumber, l.PostingDate, l.VendorCredit, l.ManualVendorCredit
+  FROM AppliedPaymentsAP ap JOIN InvoiceLineItems l ON l.LineItemID = ap.LineItemID
+  WHERE ap.PaymentID = $1 AND ap.InvoiceID = $2 AND NOT ap.IsDeleted ORDER BY l.LineItemID
+$$;
+
+-- PaymentItem, CommonClasses (check printing): "EXEC GetLineItemsWithBalances <InvoiceID>" -> the
+-- invoice's lines that still owe, with AmountApplied and RemainingBalance.
+CREATE OR REPLACE FUNCTION GetLineItemsWithBalances(InvoiceID integer) RETURNS TABLE (
+  LineItemID integer, InvoiceID integer, InvoiceNumber varchar, VendorCodeID integer, VendorCode varchar, Description varchar, LongDescription text,
+  ExpenseGLAccountID integer, ExpenseAccount text, Amount numeric, CostCenterID integer, CostCenterName varchar, Quantity numeric,
+  UnitOfMeasure varchar, UnitPrice numeric, Is1099Item boolean, Adjustment numeric, WorkOrderNumber varchar, PostingDate timestamp,
+  VendorCredit boolean, ManualVendorCredit boolean, AmountApplied numeric, RemainingBalance numeric, RecNextAmount numeric,
+  ROUnitAccountID integer, UnitID integer, PostingCodeID integer, GLTransactionID integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM LoadInvoiceLineItems($1) l WHERE l.RemainingBalance <> 0 $$;
+
+-- frmPayment: "EXEC GetAppliedPaymentsAP <LineItemID>" -> what payments applied to the line.
+CREATE OR REPLACE FUNCTION GetAppliedPaymentsAP(LineItemID integer) RETURNS TABLE (AmountApplied numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(sum(ap.Amount), 0) FROM AppliedPaymentsAP ap JOIN Payments p ON p.PaymentID = ap.PaymentID
+  WHERE ap.LineItemID = $1 AND NOT ap.IsDeleted AND NOT p.Voided
+$$;
+
+-- frmPayment, frmRecurringInvoices, frmMemorizedInvoices, frmSelectRecurringInvoice: "EXEC GetAccountName <AccountID>".
+CREATE OR REPLACE FUNCTION GetAccountName(AccountID integer) RETURNS TABLE (AccountName text)
+LANGUAGE sql STABLE AS $$ SELECT a.AccountNumber || ' - ' || a.AccountName FROM Accounts a WHERE a.AccountID = $1 $$;
+
+-- Many forms: "[GetCostCenterName]" @CostCenterID -> the name.
+CREATE OR REPLACE FUNCTION GetCostCenterName(CostCenterID integer) RETURNS TABLE (CostCenterName varchar)
+LANGUAGE sql STABLE AS $$ SELECT c.CostCenterName FROM CostCenters c WHERE c.CostCenterID = $1 $$;
+
+-- Payment viewer, check printing, vendor info: "EXEC GetBankAccountNumber <AccountID>".
+CREATE OR REPLACE FUNCTION GetBankAccountNumber(AccountID integer) RETURNS TABLE (BankAccountNumber varchar)
+LANGUAGE sql STABLE AS $$ SELECT a.BankAccountNumber FROM Accounts a WHERE a.AccountID = $1 $$;
+
+-- Check printing: "EXEC LoadBankFromAccountID <AccountID>" -> the bank of a bank account.
+CREATE OR REPLACE FUNCTION LoadBankFromAccountID(AccountID integer) RETURNS SETOF Banks
+LANGUAGE sql STABLE AS $$ SELECT b.* FROM Banks b JOIN Accounts a ON a.BankID = b.BankID WHERE a.AccountID = $1 $$;
+
+-- Check printing, frmGLViewer: "EXEC LoadGLAccount <AccountID>" -> the account.
+CREATE OR REPLACE FUNCTION LoadGLAccount(AccountID integer) RETURNS SETOF Accounts
+LANGUAGE sql STABLE AS $$ SELECT a.* FROM Accounts a WHERE a.AccountID = $1 $$;
+
+-- Check printing, frmReclassExpense: "EXEC GetAccountInfo <AccountID>, <0 number | 1 name>" -> that text.
+CREATE OR REPLACE FUNCTION GetAccountInfo(AccountID integer, Info integer) RETURNS TABLE (AccountInfo varchar)
+LANGUAGE sql STABLE AS $$ SELECT CASE WHEN coalesce($2, 0) = 0 THEN a.AccountNumber ELSE a.AccountName END FROM Accounts a WHERE a.AccountID = $1 $$;
+
+-- AccountPaymentCollection, 053: "EXEC GetAccountInfoWithBalance <ClientID>, <AccountID>" -> the account and its GL balance.
+CREATE OR REPLACE FUNCTION GetAccountInfoWithBalance(ClientID integer, AccountID integer) RETURNS TABLE (AccountID integer, AccountNumber varchar,
+  AccountName varchar, BankAccountNumber varchar, BankID integer, Balance numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.AccountNumber, a.AccountName, a.BankAccountNumber, a.BankID,
+    coalesce((SELECT sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END) FROM GeneralLedger g WHERE g.AccountID = a.AccountID AND NOT g.IsDeleted), 0)
+  FROM Accounts a WHERE a.AccountID = $2 AND a.ClientID = $1
+$$;
+
+-- APTransaction.VoidPayment: "EXEC LoadPaymentGLEntries <PaymentID>" -> the GL rows the payment posted.
+CREATE OR REPLACE FUNCTION LoadPaymentGLEntries(PaymentID integer) RETURNS SETOF GeneralLedger
+LANGUAGE sql STABLE AS $$
+  SELECT g.* FROM GeneralLedger g JOIN Payments p ON p.GLTransactionID = g.TransactionID AND p.GLTransactionID > 0
+  WHERE p.PaymentID = $1 AND NOT g.IsDeleted ORDER BY g.GLID
+$$;
+
+-- APTransaction.VoidPayment: "EXEC ReversePayment <PaymentID>, <TokenID>, <UserID>": the payment is
+-- voided under the reversal's GL transaction and what it paid is free again.
+CREATE OR REPLACE FUNCTION ReversePayment(PaymentID integer, TokenID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Payments SET Voided = true, VoidDate = LOCALTIMESTAMP, VoidGLTransactionID = coalesce($2, 0), ModifiedBy = $3, LastModified = LOCALTIMESTAMP
+  WHERE Payments.PaymentID = $1;
+  UPDATE AppliedPaymentsAP SET IsDeleted = true WHERE AppliedPaymentsAP.PaymentID = $1;
+$$;
+
+-- frmViewPayment, frmPaymentViewerDetails: "[StopPayment]" @PaymentID, @Reason, @EmployeeID.
+CREATE OR REPLACE FUNCTION StopPayment(PaymentID integer, Reason text, EmployeeID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Payments SET StopPayment = true, StopPaymentReason = $2, StopPaymentBy = coalesce($3, 0), StopPaymentDate = LOCALTIMESTAMP, LastModified = LOCALTIMESTAMP
+  WHERE Payments.PaymentID = $1
+$$;
