@@ -314,6 +314,10 @@ LANGUAGE sql AS $$ SELECT ApproveInvoice($1, $2, $3, $4, $5, $6) $$;
 
 -- ===== Paying invoices, printing checks, the payment viewer =====
 
+-- A check number as a number (Payments.CheckNumber is text; a non-numeric one counts as 0).
+CREATE OR REPLACE FUNCTION ap_checknum(CheckNumber text) RETURNS bigint
+LANGUAGE sql IMMUTABLE AS $$ SELECT CASE WHEN $1 ~ '^[0-9]{1,18}$' THEN $1::bigint ELSE 0 END $$;
+
 -- A payment as Payment(dr) and the payment viewer read it, with its association, account and
 -- (for one invoice) the invoice it pays.
 CREATE OR REPLACE FUNCTION ap_paymentrows(PaymentID integer, InvoiceID integer) RETURNS TABLE (
@@ -329,7 +333,7 @@ CREATE OR REPLACE FUNCTION ap_paymentrows(PaymentID integer, InvoiceID integer) 
 LANGUAGE sql STABLE AS $$
   SELECT p.PaymentID, p.ClientID, c.ClientName, p.PaymentGLAccountID, p.PaymentGLAccountID, a.AccountNumber, a.AccountName,
     a.BankAccountNumber, p.PaymentCCID, cc.CostCenterName, p.PayeeName, p.PayeeType, p.PayeeID, p.PaymentType,
-    p.CheckNumber, p.CheckNumberSeries, p.Amount, p.PaymentDate, p.Memo, p.PayeeAddress,
+    ap_checknum(p.CheckNumber::text), p.CheckNumberSeries, p.Amount, p.PaymentDate, p.Memo, p.PayeeAddress,
     pa.Address1, pa.Address2, pa.City, pa.State, pa.Zip, pa.Country,
     p.Printed, p.GLTransactionID, p.APBasis, p.APBasis, p.Voided, p.VoidDate, p.VoidReason, p.BatchID,
     p.Manual, p.FromAPI, p.AcceptedAPI, p.StopPayment, p.StopPaymentBy, p.StopPaymentDate, p.StopPaymentReason,
@@ -385,15 +389,15 @@ DECLARE id integer := $1; num bigint := coalesce($9, 0);
 BEGIN
   IF coalesce(id, 0) <= 0 THEN
     IF num = 0 AND NOT coalesce($19, false) THEN
-      SELECT greatest(coalesce(max(p.CheckNumber) + 1, 0), coalesce(min(a.StartingCheckNumber), 1)) INTO num
-      FROM Accounts a LEFT JOIN Payments p ON p.PaymentGLAccountID = a.AccountID AND NOT p.IsDeleted AND p.CheckNumber > 0
+      SELECT greatest(coalesce(max(ap_checknum(p.CheckNumber::text)) + 1, 0), coalesce(min(a.StartingCheckNumber), 1)) INTO num
+      FROM Accounts a LEFT JOIN Payments p ON p.PaymentGLAccountID = a.AccountID AND NOT p.IsDeleted
       WHERE a.AccountID = $3;
     END IF;
-    INSERT INTO Payments (ClientID, CheckNumber, CreatedBy) VALUES ($2, coalesce(num, 0), $22) RETURNING Payments.PaymentID INTO id;
+    INSERT INTO Payments (ClientID, CheckNumber, CreatedBy) VALUES ($2, coalesce(num, 0)::text, $22) RETURNING Payments.PaymentID INTO id;
   END IF;
   UPDATE Payments p SET ClientID = $2, PaymentGLAccountID = coalesce($3, 0), PaymentCCID = coalesce($4, 0), PayeeName = $5,
     PayeeType = coalesce($6, 0), PayeeID = coalesce($7, 0), PaymentType = coalesce($8, 0),
-    CheckNumber = CASE WHEN coalesce($9, 0) > 0 THEN $9 ELSE p.CheckNumber END, Amount = coalesce($10, 0), PaymentDate = $11,
+    CheckNumber = CASE WHEN coalesce($9, 0) > 0 THEN $9::text ELSE p.CheckNumber END, Amount = coalesce($10, 0), PaymentDate = $11,
     Memo = $12, PayeeAddress = $13, Printed = coalesce($14, false), GLTransactionID = coalesce($15, 0), APBasis = coalesce($16, 0),
     Voided = coalesce($17, false), BatchID = coalesce($18, 0), Manual = coalesce($19, false), FromAPI = coalesce($20, false),
     ManualCheckNumSeries = coalesce($21, 0), ModifiedBy = $22, LastModified = LOCALTIMESTAMP
@@ -403,7 +407,7 @@ END $$;
 
 -- Payment.Save, 060: "EXEC GetPaymentCheckNumber <PaymentID>" -> the check number it was given.
 CREATE OR REPLACE FUNCTION GetPaymentCheckNumber(PaymentID integer) RETURNS TABLE (CheckNumber bigint)
-LANGUAGE sql STABLE AS $$ SELECT p.CheckNumber FROM Payments p WHERE p.PaymentID = $1 $$;
+LANGUAGE sql STABLE AS $$ SELECT ap_checknum(p.CheckNumber::text) FROM Payments p WHERE p.PaymentID = $1 $$;
 
 -- Payment.Save (failed post), APTransaction: "EXEC ClearPayment <PaymentID>, <UserID>" voids the
 -- payment and frees what it paid.

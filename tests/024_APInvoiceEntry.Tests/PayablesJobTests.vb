@@ -87,4 +87,33 @@ Public Class PayablesInvoiceJobTests
         Assert.True(d.SelectFill("SELECT * FROM APApprovals WHERE IsDeleted = 0 AND InvoiceID = " & inv.InvoiceID & " AND ApproverType = 0 ORDER BY ApprovalDate", "A", ds, er), er)
         Assert.Equal("Pat Manager", ds.Tables("A").Rows.Cast(Of DataRow).Single()("ApproverName"))
     End Sub
+    <Fact>
+    Public Sub PayingAnInvoice_TakesTheNextCheckOfTheAccount_AndLeavesNothingOwing()
+        Dim inv As Invoice = NewInvoice("PJ-400")
+        Dim er As String = ""
+        Assert.True(inv.Save(er), er)
+        Dim d As CaliberData.Data = mDB.Data
+        Dim checks As New List(Of Long)
+        For Each amount In {300D, 45.5D}
+            Dim pmt As New Payment(d.ConnectionString, d.URL, d.ConnectionType, 1, False, AlmeVo.Enums.PaymentTypes.Check)
+            pmt.ClientID = 1
+            pmt.PaymentGLAccountID1 = 1
+            pmt.PayeeType = AlmeVo.Enums.ObjectTypes.Vendor
+            pmt.PayeeID = 1
+            pmt.PayeeName = "Greenway Landscaping"
+            pmt.Amount = amount
+            pmt.PaymentDate = New Date(2026, 3, 10)
+            pmt.Invoices.Add(inv)
+            Assert.True(pmt.SaveNoPost(d, er), er)
+            checks.Add(pmt.PostedCheckNumber)
+            Dim line As InvoiceLineItem = inv.LineItems.Cast(Of InvoiceLineItem).Single(Function(l) l.Amount = amount)
+            Dim applied As New AppliedPaymentAP(d.ConnectionString, d.URL, d.ConnectionType, 1) With {
+                .PaymentID = pmt.PaymentID, .InvoiceID = inv.InvoiceID, .LineItemID = line.LineItemID, .PaymentGLAccount = 1, .CostCenterID = line.CostCenterID, .Amount = amount}
+            Assert.True(applied.Save(er), er)
+        Next
+        ' Checks of one account are numbered in series, from its starting number (1001) on.
+        Assert.True(checks(0) >= 1001)
+        Assert.Equal(checks(0) + 1, checks(1))
+        Assert.All(Reload(inv.InvoiceID).LineItems.Cast(Of InvoiceLineItem), Sub(l) Assert.Equal(0D, CDec(l.RemainingBalance)))
+    End Sub
 End Class
