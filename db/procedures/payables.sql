@@ -572,3 +572,268 @@ LANGUAGE sql AS $$
   UPDATE Payments SET StopPayment = true, StopPaymentReason = $2, StopPaymentBy = coalesce($3, 0), StopPaymentDate = LOCALTIMESTAMP, LastModified = LOCALTIMESTAMP
   WHERE Payments.PaymentID = $1
 $$;
+
+-- ===== Vendors =====
+
+-- A vendor as Vendor(dr) reads it: its columns and its web login.
+DROP VIEW IF EXISTS APVendorRow CASCADE;
+CREATE VIEW APVendorRow AS SELECT v.*, l.Username, l.Password FROM Vendors v LEFT JOIN Logins l ON l.LoginID = v.LoginID AND v.LoginID > 0;
+
+-- Vendor.Save: "SaveVendor" with the vendor's 58 values -> NewID.
+CREATE OR REPLACE FUNCTION SaveVendor(VendorID integer, VendorType integer, CompanyName text, dba text, Location text, PrimaryContactName text,
+  Phone text, Mobile text, Fax text, Email text, Website text, Facebook text, Twitter text, LinkedIn text, Address1 text, Address2 text, City text,
+  County text, State text, Zip text, Country text, RemitAddress1 text, RemitAddress2 text, RemitCity text, RemitState text, RemitZip text,
+  RemitCountry text, SameAsLocation boolean, VAcctNumber text, EIN text, StateTaxID text, VAcctTypeID integer, AcctTermsID integer,
+  CreditLimit numeric, CheckDisplayName text, PaymentTypesAccepted integer, Requires1099 boolean, Type1099 integer, BusinessLicense text,
+  ContractorLicense text, EDDRequired boolean, EDDReported boolean, IsSoleProprietor boolean, SoleProprietorName text, SSN text,
+  IsActive boolean, VendorCode text, CombinePayments boolean, InsuranceExempt boolean, ACHActive boolean, ACHBankName text,
+  ACHAccountNumber text, ACHRoutingNumber text, FedTaxID text, StateTaxIDNum text, SSNum text, CorporateAccountingPayee boolean, UserID integer)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE id integer := $1;
+BEGIN
+  IF coalesce(id, 0) <= 0 THEN
+    INSERT INTO Vendors (CompanyName, CreatedBy) VALUES (coalesce($3, ''), $58) RETURNING Vendors.VendorID INTO id;
+  END IF;
+  UPDATE Vendors v SET VendorType = coalesce($2, 0), CompanyName = coalesce($3, ''), DBA = $4, Location = $5, PrimaryContactName = $6,
+    Phone = $7, Mobile = $8, Fax = $9, Email = $10, Website = $11, Facebook = $12, Twitter = $13, LinkedIn = $14, Address1 = $15, Address2 = $16,
+    City = $17, County = $18, State = $19, Zip = $20, Country = $21, RemitAddress1 = $22, RemitAddress2 = $23, RemitCity = $24, RemitState = $25,
+    RemitZip = $26, RemitCountry = $27, SameAsLocation = coalesce($28, true), VAcctNumber = $29, EIN = $30, StateTaxID = $31,
+    VAcctTypeID = coalesce($32, 0), AcctTermsID = coalesce($33, 0), CreditLimit = coalesce($34, 0), CheckDisplayName = $35,
+    PaymentTypesAccepted = coalesce($36, 0), Requires1099 = coalesce($37, false), Type1099 = coalesce($38, 0), BusinessLicense = $39,
+    ContractorLicense = $40, EDDRequired = coalesce($41, false), EDDReported = coalesce($42, false), IsSoleProprietor = coalesce($43, false),
+    SoleProprietorName = $44, SSN = $45, IsActive = coalesce($46, true), VendorCode = $47, CombinePayments = coalesce($48, false),
+    InsuranceExempt = coalesce($49, false), ACHActive = coalesce($50, false), ACHBankName = $51, ACHAccountNumber = $52, ACHRoutingNumber = $53,
+    FedTaxID = $54, StateTaxIDNum = $55, SSNum = $56, CorporateAccountingPayee = coalesce($57, false), ModifiedBy = $58, LastModified = LOCALTIMESTAMP
+  WHERE v.VendorID = id;
+  RETURN QUERY SELECT id;
+END $$;
+
+-- Vendor management (frmDXMain): "EXEC LoadVendor <VendorID>" -> the vendor.
+CREATE OR REPLACE FUNCTION LoadVendor(VendorID integer) RETURNS SETOF APVendorRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM APVendorRow v WHERE v.VendorID = $1 $$;
+
+-- Vendor management, invoice entry, vendor credits: "EXEC LoadVendors" -> every vendor not deleted.
+CREATE OR REPLACE FUNCTION LoadVendors() RETURNS SETOF APVendorRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM APVendorRow v WHERE NOT v.IsDeleted ORDER BY v.CompanyName $$;
+
+-- frmInvoiceEntry, frmVendorCredit: "EXEC LoadVendorsByName <name>, <ClientID>" -> vendors of that name,
+-- with whether the association may use them (DoNotAllow) and whether they are assigned to it.
+CREATE OR REPLACE FUNCTION LoadVendorsByName(Name text, ClientID integer) RETURNS TABLE (VendorID integer, CompanyName varchar, VendorCode varchar,
+  DoNotAllow boolean, Assigned boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT v.VendorID, v.CompanyName, v.VendorCode, coalesce(va.DoNotAllow, v.DoNotAllow), va.VendorID IS NOT NULL
+  FROM Vendors v LEFT JOIN VendorAssignments va ON va.VendorID = v.VendorID AND va.RefType = 1 AND va.RefID = $2
+  WHERE lower(v.CompanyName) = lower($1) AND NOT v.IsDeleted ORDER BY v.VendorID
+$$;
+
+-- frmInvoiceEntry, frmVendorCredit: "EXEC LoadVendorsForClientShort <ClientID>" -> the vendors the
+-- association may use (assigned ones first).
+CREATE OR REPLACE FUNCTION LoadVendorsForClientShort(ClientID integer) RETURNS TABLE (VendorID integer, CompanyName varchar, VendorCode varchar,
+  CheckDisplayName varchar, AcctTermsID integer, PaymentTypesAccepted integer, CombinePayments boolean, Requires1099 boolean,
+  InsuranceExempt boolean, Assigned boolean, DoNotAllow boolean, AccountNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT v.VendorID, v.CompanyName, v.VendorCode, v.CheckDisplayName, v.AcctTermsID, v.PaymentTypesAccepted, v.CombinePayments, v.Requires1099,
+    v.InsuranceExempt, va.VendorID IS NOT NULL, coalesce(va.DoNotAllow, false), va.AccountNumber
+  FROM Vendors v LEFT JOIN VendorAssignments va ON va.VendorID = v.VendorID AND va.RefType = 1 AND va.RefID = $1
+  WHERE NOT v.IsDeleted AND v.IsActive AND NOT coalesce(va.DoNotAllow, false)
+  ORDER BY va.VendorID IS NULL, v.CompanyName
+$$;
+
+-- frmSelectVendors: "EXEC LoadVendorsForClientWithAssignment <ClientID>" -> every vendor with Assigned.
+CREATE OR REPLACE FUNCTION LoadVendorsForClientWithAssignment(ClientID integer) RETURNS TABLE (VendorID integer, CompanyName varchar, VendorCode varchar,
+  Assigned boolean, DoNotAllow boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT v.VendorID, v.CompanyName, v.VendorCode, va.VendorID IS NOT NULL, coalesce(va.DoNotAllow, false)
+  FROM Vendors v LEFT JOIN VendorAssignments va ON va.VendorID = v.VendorID AND va.RefType = 1 AND va.RefID = $1
+  WHERE NOT v.IsDeleted ORDER BY v.CompanyName
+$$;
+
+-- frmSelectVendors: "EXEC LoadVendorsForClientWithInvoices <ClientID>" -> VendorID of vendors with invoices there.
+CREATE OR REPLACE FUNCTION LoadVendorsForClientWithInvoices(ClientID integer) RETURNS TABLE (VendorID integer)
+LANGUAGE sql STABLE AS $$ SELECT DISTINCT i.PayeeID FROM Invoices i WHERE i.ClientID = $1 AND i.PayeeType = 14 AND NOT i.IsDeleted $$;
+
+-- frmSelectOrAddVendor: "[MCB_LoadVendors]" -> the vendors (id, name, code).
+CREATE OR REPLACE FUNCTION MCB_LoadVendors() RETURNS TABLE (VendorID integer, CompanyName varchar, VendorCode varchar)
+LANGUAGE sql STABLE AS $$ SELECT v.VendorID, v.CompanyName, v.VendorCode FROM Vendors v WHERE NOT v.IsDeleted ORDER BY v.CompanyName $$;
+
+-- Vendor management search: "EXEC LoadSearchData_Vendors" -> the vendors with their contact data.
+CREATE OR REPLACE FUNCTION LoadSearchData_Vendors() RETURNS SETOF APVendorRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM APVendorRow v WHERE NOT v.IsDeleted ORDER BY v.CompanyName $$;
+
+-- frmSelectVendors (XML export): "LoadVendorsForXML" <where text> -> the vendors (and, where the stand-in
+-- hands over one result set, without their contacts table V1).
+CREATE OR REPLACE FUNCTION LoadVendorsForXML(WhereClause text) RETURNS SETOF APVendorRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM APVendorRow v WHERE NOT v.IsDeleted ORDER BY v.CompanyName $$;
+
+-- frmVendors, frmDXMain: "EXEC [CheckVendorUsage] <VendorID>" -> how many invoices and payments name the vendor.
+CREATE OR REPLACE FUNCTION CheckVendorUsage(VendorID integer) RETURNS TABLE (UsageCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT ((SELECT count(*) FROM Invoices i WHERE i.PayeeType = 14 AND i.PayeeID = $1 AND NOT i.IsDeleted)
+        + (SELECT count(*) FROM Payments p WHERE p.PayeeType = 14 AND p.PayeeID = $1 AND NOT p.IsDeleted))::integer
+$$;
+
+-- frmVendors: "[MergeVendor]" @OldVendorID, @NewVendorID, @UserID: the old vendor's invoices, payments
+-- and assignments move to the new one, and the old one is deleted.
+CREATE OR REPLACE FUNCTION MergeVendor(OldVendorID integer, NewVendorID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Invoices SET PayeeID = $2 WHERE PayeeType = 14 AND PayeeID = $1;
+  UPDATE Payments SET PayeeID = $2 WHERE PayeeType = 14 AND PayeeID = $1;
+  UPDATE VendorAssignments a SET VendorID = $2 WHERE a.VendorID = $1
+    AND NOT EXISTS (SELECT 1 FROM VendorAssignments b WHERE b.VendorID = $2 AND b.RefType = a.RefType AND b.RefID = a.RefID);
+  DELETE FROM VendorAssignments WHERE VendorAssignments.VendorID = $1;
+  UPDATE Vendors SET IsDeleted = true, ModifiedBy = $3, LastModified = LOCALTIMESTAMP WHERE Vendors.VendorID = $1;
+$$;
+
+-- frmVendors (remit to rental owner): "EXEC [SaveNewVendorAssignments] <VendorID>, <ClientID>" assigns the vendor to the association.
+CREATE OR REPLACE FUNCTION SaveNewVendorAssignments(VendorID integer, ClientID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO VendorAssignments (VendorID, RefID, RefType) SELECT $1, $2, 1
+  WHERE NOT EXISTS (SELECT 1 FROM VendorAssignments a WHERE a.VendorID = $1 AND a.RefType = 1 AND a.RefID = $2)
+$$;
+
+-- Vendor.Save, frmInvoiceEntry: "EXEC SetVendorAssignment <VendorID>, <ItemType>, <ItemID>, <state>"
+-- (state 0 not assigned, 1 barred (DoNotAllow), 2 assigned); ItemType 1 a client.
+CREATE OR REPLACE FUNCTION SetVendorAssignment(VendorID integer, ItemType integer, ItemID integer, AssignState integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM VendorAssignments a WHERE a.VendorID = $1 AND a.RefType = CASE WHEN $2 = 14 THEN 1 ELSE $2 END AND a.RefID = $3;
+  INSERT INTO VendorAssignments (VendorID, RefType, RefID, DoNotAllow)
+  SELECT $1, CASE WHEN $2 = 14 THEN 1 ELSE $2 END, $3, $4 = 1 WHERE coalesce($4, 0) <> 0;
+$$;
+
+-- Vendor.LoadAssignments: "EXEC LoadVendorAssignmentsByVendorID <VendorID>" -> VendorID, RefID, RefType, DoNotAllow.
+CREATE OR REPLACE FUNCTION LoadVendorAssignmentsByVendorID(VendorID integer) RETURNS TABLE (VendorAssignmentID integer, VendorID integer, RefID integer,
+  RefType integer, DoNotAllow boolean, VendorType integer, VendorTypeID integer, ClientName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.VendorAssignmentID, a.VendorID, a.RefID, a.RefType, a.DoNotAllow, v.VendorType, v.VendorTypeID, c.ClientName
+  FROM VendorAssignments a JOIN Vendors v ON v.VendorID = a.VendorID LEFT JOIN Clients c ON a.RefType = 1 AND c.ClientID = a.RefID
+  WHERE a.VendorID = $1 ORDER BY a.VendorAssignmentID
+$$;
+
+-- Vendor.Save: "EXEC DeleteVendorToActivityTypes <VendorID>", then "EXEC InsertVendorToActivityType <VendorID>, <ActivityTypeID>".
+CREATE OR REPLACE FUNCTION DeleteVendorToActivityTypes(VendorID integer) RETURNS void
+LANGUAGE sql AS $$ DELETE FROM LinkVendorToActivityType l WHERE l.VendorID = $1 $$;
+CREATE OR REPLACE FUNCTION InsertVendorToActivityType(VendorID integer, ActivityTypeID integer) RETURNS TABLE (NewID integer)
+LANGUAGE sql AS $$ INSERT INTO LinkVendorToActivityType (VendorID, ActivityTypeID) VALUES ($1, $2) RETURNING LinkID $$;
+
+-- Vendor, ucVendorInfo: "EXEC LoadVendorToActivityTypes <VendorID>" -> the vendor's activity types.
+CREATE OR REPLACE FUNCTION LoadVendorToActivityTypes(VendorID integer) RETURNS TABLE (VendorID integer, ActivityTypeID integer, ActivityType varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT l.VendorID, l.ActivityTypeID, t.ActivityType FROM LinkVendorToActivityType l JOIN VendorActivityTypes t ON t.ActivityTypeID = l.ActivityTypeID
+  WHERE l.VendorID = $1 ORDER BY t.ActivityType
+$$;
+
+-- ucVendorInfo, frmVendorReportOptions: "EXEC LoadVendorActivityTypes" -> ActivityTypeID, ActivityType.
+CREATE OR REPLACE FUNCTION LoadVendorActivityTypes() RETURNS TABLE (ActivityTypeID integer, ActivityType varchar)
+LANGUAGE sql STABLE AS $$ SELECT t.ActivityTypeID, t.ActivityType FROM VendorActivityTypes t WHERE NOT t.IsDeleted ORDER BY t.ActivityType $$;
+
+-- ucVendorInfo: "[SaveVendorActivityType]" @ActivityType, @UserID -> the new type's ID.
+CREATE OR REPLACE FUNCTION SaveVendorActivityType(ActivityType text, UserID integer) RETURNS TABLE (NewID integer)
+LANGUAGE sql AS $$ INSERT INTO VendorActivityTypes (ActivityType, CreatedBy) VALUES ($1, $2) RETURNING ActivityTypeID $$;
+
+-- ucVendorInfo: "EXEC UpdateVendorActivityType <name>, <UserID>, <ActivityTypeID>" renames it -> rows changed.
+CREATE OR REPLACE FUNCTION UpdateVendorActivityType(ActivityType text, UserID integer, ActivityTypeID integer) RETURNS TABLE (RowsChanged integer)
+LANGUAGE sql AS $$
+  WITH u AS (UPDATE VendorActivityTypes t SET ActivityType = $1 WHERE t.ActivityTypeID = $3 RETURNING 1) SELECT count(*)::integer FROM u
+$$;
+
+-- Vendor.LoadNotes, ucVendorInfo: "EXEC LoadVendorNotes <VendorID>" -> the vendor's notes (Notes of type VendorNote).
+CREATE OR REPLACE FUNCTION LoadVendorNotes(VendorID integer) RETURNS SETOF Notes
+LANGUAGE sql STABLE AS $$ SELECT n.* FROM Notes n WHERE n.RefType = 16 AND n.RefID = $1 AND NOT n.IsDeleted ORDER BY n.NoteID DESC $$;
+
+-- frmVendorNotes: "EXEC LoadVendorNote <NoteID>" -> the note.
+CREATE OR REPLACE FUNCTION LoadVendorNote(NoteID integer) RETURNS SETOF Notes
+LANGUAGE sql STABLE AS $$ SELECT n.* FROM Notes n WHERE n.NoteID = $1 $$;
+
+-- Vendor.LoadMailingMatrix: "EXEC LoadMailingMatrix <UserType>, <ID>" -> the mailing preferences (none kept: no rows).
+CREATE OR REPLACE FUNCTION LoadMailingMatrix(UserType integer, RefID integer) RETURNS TABLE (MailingType integer, Mail boolean, Email boolean)
+LANGUAGE sql STABLE AS $$ SELECT 0, false, false WHERE false $$;
+
+-- Vendor.Load1099: "EXEC LoadVendor1099 <VendorID>" -> the vendor's 1099 adjustments.
+CREATE OR REPLACE FUNCTION LoadVendor1099(VendorID integer) RETURNS TABLE (ID integer, VendorID integer, ClientID integer, ClientName varchar,
+  Amount numeric, PostingDate timestamp, Description text, IsDeleted boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT x.ID, x.VendorID, x.ClientID, c.ClientName, x.Amount, x.PostingDate, x.Description, x.IsDeleted
+  FROM Vendor1099 x LEFT JOIN Clients c ON c.ClientID = x.ClientID WHERE x.VendorID = $1 AND NOT x.IsDeleted ORDER BY x.PostingDate
+$$;
+
+-- Vendor1099.Save: "SaveVendor1099" @ID, @VendorID, @ClientID, @Amount, @PostingDate, @Description, @IsDeleted, @UserID -> NewID.
+CREATE OR REPLACE FUNCTION SaveVendor1099(ID integer, VendorID integer, ClientID integer, Amount numeric, PostingDate timestamp, Description text,
+  IsDeleted boolean, UserID integer) RETURNS TABLE (NewID integer)
+LANGUAGE plpgsql AS $$
+DECLARE id_ integer := $1;
+BEGIN
+  IF coalesce(id_, 0) <= 0 THEN INSERT INTO Vendor1099 (VendorID, CreatedBy) VALUES ($2, $8) RETURNING Vendor1099.ID INTO id_; END IF;
+  UPDATE Vendor1099 x SET VendorID = $2, ClientID = coalesce($3, 0), Amount = coalesce($4, 0), PostingDate = $5, Description = $6,
+    IsDeleted = coalesce($7, false) WHERE x.ID = id_;
+  RETURN QUERY SELECT id_;
+END $$;
+
+-- VendorContact.Save: "SaveVendorContact" with the contact's values -> NewID.
+CREATE OR REPLACE FUNCTION SaveVendorContact(VContactID integer, VendorID integer, Name text, Title text, Phone text, Mobile text, Fax text, Email text,
+  CUserID text, CPassword text, IsPrimary boolean, MaintenanceCompany boolean, HourlyRate numeric, UserID integer) RETURNS TABLE (NewID integer)
+LANGUAGE plpgsql AS $$
+DECLARE id_ integer := $1;
+BEGIN
+  IF coalesce(id_, 0) <= 0 THEN INSERT INTO VendorContacts (VendorID, CreatedBy) VALUES ($2, $14) RETURNING VendorContacts.VContactID INTO id_; END IF;
+  UPDATE VendorContacts c SET VendorID = $2, Name = $3, Title = $4, Phone = $5, Mobile = $6, Fax = $7, Email = $8, UserID = $9, Password = $10,
+    IsPrimary = coalesce($11, false), MaintenanceCompany = coalesce($12, false), HourlyRate = coalesce($13, 0) WHERE c.VContactID = id_;
+  RETURN QUERY SELECT id_;
+END $$;
+
+-- VendorInsurance.Save: "SaveVendorInsurance" @InsuranceID, @VendorID, @InsuranceCompany, @PolicyNumber,
+-- @ExpirationDate, @HoldPaymentsOnExpiration, @Type, @UserID -> NewID.
+CREATE OR REPLACE FUNCTION SaveVendorInsurance(InsuranceID integer, VendorID integer, InsuranceCompany text, PolicyNumber text, ExpirationDate timestamp,
+  HoldPaymentsOnExpiration boolean, Type integer, UserID integer) RETURNS TABLE (NewID integer)
+LANGUAGE plpgsql AS $$
+DECLARE id_ integer := $1;
+BEGIN
+  IF coalesce(id_, 0) <= 0 THEN INSERT INTO VendorInsurance (VendorID, CreatedBy) VALUES ($2, $8) RETURNING VendorInsurance.InsuranceID INTO id_; END IF;
+  UPDATE VendorInsurance i SET VendorID = $2, InsuranceCompany = $3, PolicyNumber = $4, ExpirationDate = $5,
+    HoldPaymentsOnExpiration = coalesce($6, false), Type = coalesce($7, 0), LastModified = LOCALTIMESTAMP WHERE i.InsuranceID = id_;
+  RETURN QUERY SELECT id_;
+END $$;
+
+-- frmDXMain, frmInvoiceViewer: "EXEC [LoadAllVendorInsurance]" -> every policy with its vendor.
+CREATE OR REPLACE FUNCTION LoadAllVendorInsurance() RETURNS TABLE (InsuranceID integer, VendorID integer, CompanyName varchar, InsuranceCompany varchar,
+  PolicyNumber varchar, ExpirationDate timestamp, HoldPaymentsOnExpiration boolean, Type integer, InsuranceType varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT vi.InsuranceID, vi.VendorID, v.CompanyName, vi.InsuranceCompany, vi.PolicyNumber, vi.ExpirationDate, vi.HoldPaymentsOnExpiration, vi.Type, t.InsuranceType
+  FROM VendorInsurance vi JOIN Vendors v ON v.VendorID = vi.VendorID LEFT JOIN InsuranceTypes t ON t.InsuranceTypeID = vi.Type
+  WHERE NOT vi.IsDeleted ORDER BY v.CompanyName, vi.ExpirationDate
+$$;
+
+-- FrmManageInsuranceTypes, frmInsuranceInfo: "EXEC LoadInsuranceTypes" -> InsuranceTypeID, InsuranceType.
+CREATE OR REPLACE FUNCTION LoadInsuranceTypes() RETURNS TABLE (InsuranceTypeID integer, InsuranceType varchar)
+LANGUAGE sql STABLE AS $$ SELECT t.InsuranceTypeID, t.InsuranceType FROM InsuranceTypes t WHERE NOT t.IsDeleted ORDER BY t.InsuranceType $$;
+
+-- ucVendorInfo: "[GetVendorOpenInvoiceCount]" <VendorID> -> its invoices not voided and not fully paid.
+CREATE OR REPLACE FUNCTION GetVendorOpenInvoiceCount(VendorID integer) RETURNS TABLE (OpenCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT count(*)::integer FROM Invoices i
+  WHERE i.PayeeType = 14 AND i.PayeeID = $1 AND NOT i.Voided AND NOT i.IsDeleted AND (SELECT s.PaymentStatus FROM GetInvoicePaymentStatus(i.InvoiceID) s) < 2
+$$;
+
+-- ucVendorInfo: "CheckVendorClientInvoiceCount" @ClientID, @VendorID -> the vendor's invoices at the association.
+CREATE OR REPLACE FUNCTION CheckVendorClientInvoiceCount(ClientID integer, VendorID integer) RETURNS TABLE (InvoiceCount integer)
+LANGUAGE sql STABLE AS $$ SELECT count(*)::integer FROM Invoices i WHERE i.ClientID = $1 AND i.PayeeType = 14 AND i.PayeeID = $2 AND NOT i.IsDeleted $$;
+
+-- ucVendorInfo: "[GetVendorCodeCount]" @VendorID, @VendorCode -> other vendors using that code.
+CREATE OR REPLACE FUNCTION GetVendorCodeCount(VendorID integer, VendorCode text) RETURNS TABLE (CodeCount integer)
+LANGUAGE sql STABLE AS $$ SELECT count(*)::integer FROM Vendors v WHERE lower(v.VendorCode) = lower($2) AND v.VendorID <> coalesce($1, 0) AND NOT v.IsDeleted $$;
+
+-- ucVendorInfo: "[GetInvoicePaymentStatusesForVendor]" @VendorID -> InvoiceID and PaymentStatus of each invoice.
+CREATE OR REPLACE FUNCTION GetInvoicePaymentStatusesForVendor(VendorID integer) RETURNS TABLE (InvoiceID integer, PaymentStatus integer)
+LANGUAGE sql STABLE AS $$
+  SELECT i.InvoiceID, (SELECT s.PaymentStatus FROM GetInvoicePaymentStatus(i.InvoiceID) s) FROM Invoices i
+  WHERE i.PayeeType = 14 AND i.PayeeID = $1 AND NOT i.IsDeleted
+$$;
+
+-- ucVendorInfo: "EXEC [LoadInvoicesFromSinceDate] <PayeeType>, <PayeeID>, <from>, <UserID>, <corporate>" -> the payee's invoices since then.
+CREATE OR REPLACE FUNCTION LoadInvoicesFromSinceDate(PayeeType integer, PayeeID integer, FromDate timestamp, UserID integer, Corporate integer) RETURNS SETOF APInvoiceRow
+LANGUAGE sql STABLE AS $$
+  SELECT r.* FROM ap_invoicerows(NULL) r WHERE r.PayeeType = $1 AND r.PayeeID = $2 AND (r.InvoiceDate >= $3 OR $3 IS NULL) ORDER BY r.InvoiceDate DESC
+$$;
+
+-- ucVendorInfo: "EXEC LoadVendorAccountingTypes" -> the vendor account types (VAcctTypeID); none kept beyond the plain one.
+CREATE OR REPLACE FUNCTION LoadVendorAccountingTypes() RETURNS TABLE (VAcctTypeID integer, VAcctType varchar)
+LANGUAGE sql STABLE AS $$ SELECT DISTINCT v.VAcctTypeID, ('Type ' || v.VAcctTypeID)::varchar FROM Vendors v ORDER BY 1 $$;

@@ -126,3 +126,39 @@ ALTER TABLE AppliedPaymentsAP ADD COLUMN IF NOT EXISTS GLTransactionID integer N
 ALTER TABLE AppliedPaymentsAP ADD COLUMN IF NOT EXISTS CreatedBy integer;
 ALTER TABLE AppliedPaymentsAP ADD COLUMN IF NOT EXISTS DateCreated timestamp DEFAULT LOCALTIMESTAMP;
 ALTER TABLE AppliedPaymentsAP ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+-- Vendors' contacts, 1099 adjustments and activity types (SaveVendorContact, SaveVendor1099,
+-- SaveVendorActivityType, InsertVendorToActivityType).
+CREATE TABLE IF NOT EXISTS VendorContacts (VContactID serial PRIMARY KEY);
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS VendorID integer NOT NULL DEFAULT 0;
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS Name varchar(100);
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS Title varchar(100);
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS Phone varchar(30);
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS Mobile varchar(30);
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS Fax varchar(30);
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS Email varchar(255);
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS UserID varchar(100);
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS Password varchar(100);
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS IsPrimary boolean NOT NULL DEFAULT false;
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS MaintenanceCompany boolean NOT NULL DEFAULT false;
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS HourlyRate numeric(19,4) NOT NULL DEFAULT 0;
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS CreatedBy integer;
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+CREATE TABLE IF NOT EXISTS Vendor1099 (ID serial PRIMARY KEY);
+ALTER TABLE Vendor1099 ADD COLUMN IF NOT EXISTS VendorID integer NOT NULL DEFAULT 0;
+ALTER TABLE Vendor1099 ADD COLUMN IF NOT EXISTS ClientID integer NOT NULL DEFAULT 0;
+ALTER TABLE Vendor1099 ADD COLUMN IF NOT EXISTS Amount numeric(19,4) NOT NULL DEFAULT 0;
+ALTER TABLE Vendor1099 ADD COLUMN IF NOT EXISTS PostingDate timestamp;
+ALTER TABLE Vendor1099 ADD COLUMN IF NOT EXISTS Description text;
+ALTER TABLE Vendor1099 ADD COLUMN IF NOT EXISTS CreatedBy integer;
+ALTER TABLE Vendor1099 ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+CREATE TABLE IF NOT EXISTS VendorActivityTypes (ActivityTypeID serial PRIMARY KEY);
+ALTER TABLE VendorActivityTypes ADD COLUMN IF NOT EXISTS ActivityType varchar(100);
+ALTER TABLE VendorActivityTypes ADD COLUMN IF NOT EXISTS CreatedBy integer;
+ALTER TABLE VendorActivityTypes ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+CREATE TABLE IF NOT EXISTS LinkVendorToActivityType (LinkID serial PRIMARY KEY);
+ALTER TABLE LinkVendorToActivityType ADD COLUMN IF NOT EXISTS VendorID integer NOT NULL DEFAULT 0;
+ALTER TABLE LinkVendorToActivityType ADD COLUMN IF NOT EXISTS ActivityTypeID integer NOT NULL DEFAULT 0;

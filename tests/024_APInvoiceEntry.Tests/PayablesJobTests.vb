@@ -117,3 +117,40 @@ Public Class PayablesInvoiceJobTests
         Assert.All(Reload(inv.InvoiceID).LineItems.Cast(Of InvoiceLineItem), Sub(l) Assert.Equal(0D, CDec(l.RemainingBalance)))
     End Sub
 End Class
+
+' Vendors (vendor management, add vendor): a vendor saved through the program's Vendor class with its
+' assignment to an association, read back as the vendor forms read it (LoadVendor, its assignments).
+Public Class PayablesVendorJobTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Common_Objects.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+    End Sub
+
+    <Fact>
+    Public Sub SavingAVendor_WithAnAssignment_IsLoadedBackWithIt()
+        Dim d As CaliberData.Data = mDB.Data
+        Dim v As New Vendor(d.ConnectionString, d.URL, d.ConnectionType, 1)
+        v.CompanyName = "Clearwater Pools"
+        v.VendorCode = "CLEAR"
+        v.Email = "office@clearwater.example.com"
+        v.Requires1099 = True
+        v.Assignments.Add(New VendorAssignment(0, AlmeVo.Enums.ObjectTypes.Client, 2, VendorAssignment.AssignStates.Assigned) With {.Changed = True})
+        v.AssignmentsChanged = True
+        Dim er As String = ""
+        Assert.True(v.Save(er), er)
+        Assert.True(v.VendorID > 2)
+
+        Dim ds As New DataSet
+        Assert.True(d.SelectFill("EXEC LoadVendor " & v.VendorID, "V", ds, er), er)
+        Dim back As New Vendor(ds.Tables("V").Rows(0), d.ConnectionString, d.URL, d.ConnectionType, 1)
+        Assert.Equal("Clearwater Pools|CLEAR|office@clearwater.example.com|True", back.CompanyName & "|" & back.VendorCode & "|" & back.Email & "|" & back.Requires1099)
+        back.ReloadAssignments()
+        Dim a As VendorAssignment = back.Assignments.Cast(Of VendorAssignment).Single()
+        Assert.Equal("2|Assigned", a.ItemID & "|" & a.AssignState.ToString())
+    End Sub
+End Class
