@@ -837,3 +837,105 @@ $$;
 -- ucVendorInfo: "EXEC LoadVendorAccountingTypes" -> the vendor account types (VAcctTypeID); none kept beyond the plain one.
 CREATE OR REPLACE FUNCTION LoadVendorAccountingTypes() RETURNS TABLE (VAcctTypeID integer, VAcctType varchar)
 LANGUAGE sql STABLE AS $$ SELECT DISTINCT v.VAcctTypeID, ('Type ' || v.VAcctTypeID)::varchar FROM Vendors v ORDER BY 1 $$;
+
+-- ===== Vendor credits and other payees =====
+
+-- A vendor credit as VendorCreditMemo(dr) and frmVendorCredits read it: what was applied and what is open.
+CREATE OR REPLACE FUNCTION ap_vendorcreditrows() RETURNS TABLE (VendorCreditID integer, ClientID integer, ClientName varchar, PayeeType integer,
+  PayeeID integer, VendorID integer, PayeeName varchar, CompanyName varchar, Description text, RefNumber varchar, Amount numeric, AppliedAmount numeric,
+  OpenBalance numeric, PostToGLDate timestamp, PostToGL boolean, EntryDate timestamp, CreditGLAccountID integer, DebitGLAccountID integer,
+  ExpenseGLAccount text, GLTransactionID integer, CostCenterID integer, Is1099Item boolean, APBasis integer)
+LANGUAGE sql STABLE AS $$
+  SELECT m.VendorCreditID, m.ClientID, c.ClientName, m.PayeeType, m.PayeeID, m.PayeeID, ap_payeename(m.PayeeType, m.PayeeID), ap_payeename(m.PayeeType, m.PayeeID),
+    m.Description, m.RefNumber, m.Amount, coalesce(x.Applied, 0), m.Amount - coalesce(x.Applied, 0), m.PostToGLDate, m.PostToGL, m.EntryDate,
+    m.CreditGLAccountID, m.DebitGLAccountID, a.AccountNumber || ' - ' || a.AccountName, m.GLTransactionID, m.CostCenterID, m.Is1099Item, coalesce(c.APBasis, 0)
+  FROM VendorCreditMemos m LEFT JOIN Clients c ON c.ClientID = m.ClientID LEFT JOIN Accounts a ON a.AccountID = m.CreditGLAccountID
+  LEFT JOIN LATERAL (SELECT sum(v.AppliedAmount) AS Applied FROM VendorCreditApplications v WHERE v.VendorCreditID = m.VendorCreditID AND NOT v.IsDeleted) x ON true
+  WHERE NOT m.IsDeleted
+$$;
+CREATE OR REPLACE VIEW APVendorCreditRow AS SELECT * FROM ap_vendorcreditrows() WHERE false;
+
+-- VendorCreditMemo.Save: "[SaveVendorCreditMemo]" with the credit's values -> NewID.
+CREATE OR REPLACE FUNCTION SaveVendorCreditMemo(VendorCreditID integer, ClientID integer, PayeeType integer, PayeeID integer, Description text,
+  RefNumber text, Amount numeric, PostToGLDate timestamp, PostToGL boolean, EntryDate timestamp, GLExpenseAccount integer, GLDebitAccount integer,
+  GLTransactionID integer, CostCenterID integer, Is1099Item boolean, VoidGLTransactionID integer, IsDeleted boolean, UserID integer)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE id_ integer := $1;
+BEGIN
+  IF coalesce(id_, 0) <= 0 THEN INSERT INTO VendorCreditMemos (ClientID, CreatedBy) VALUES ($2, $18) RETURNING VendorCreditMemos.VendorCreditID INTO id_; END IF;
+  UPDATE VendorCreditMemos m SET ClientID = $2, PayeeType = coalesce($3, 0), PayeeID = coalesce($4, 0), Description = $5, RefNumber = $6,
+    Amount = coalesce($7, 0), PostToGLDate = $8, PostToGL = coalesce($9, false), EntryDate = $10, CreditGLAccountID = coalesce($11, 0),
+    DebitGLAccountID = coalesce($12, 0), GLTransactionID = coalesce($13, 0), CostCenterID = coalesce($14, 0), Is1099Item = coalesce($15, false),
+    VoidGLTransactionID = coalesce($16, 0), IsDeleted = coalesce($17, false)
+  WHERE m.VendorCreditID = id_;
+  RETURN QUERY SELECT id_;
+END $$;
+
+-- VendorCreditApplication.Save: "[SaveVendorCreditApplication]" @VendorCreditItemID, @VendorCreditID,
+-- @InvoiceID, @InvoiceLineItemID, @AppliedAmount, @IsDeleted, @UserID -> NewID.
+CREATE OR REPLACE FUNCTION SaveVendorCreditApplication(VendorCreditItemID integer, VendorCreditID integer, InvoiceID integer, InvoiceLineItemID integer,
+  AppliedAmount numeric, IsDeleted boolean, UserID integer) RETURNS TABLE (NewID integer)
+LANGUAGE plpgsql AS $$
+DECLARE id_ integer := $1;
+BEGIN
+  IF coalesce(id_, 0) <= 0 THEN INSERT INTO VendorCreditApplications (VendorCreditID, CreatedBy) VALUES ($2, $7) RETURNING VendorCreditApplications.VendorCreditItemID INTO id_; END IF;
+  UPDATE VendorCreditApplications v SET VendorCreditID = $2, InvoiceID = coalesce($3, 0), InvoiceLineItemID = coalesce($4, 0),
+    AppliedAmount = coalesce($5, 0), IsDeleted = coalesce($6, false), ModifiedBy = $7, LastModified = LOCALTIMESTAMP
+  WHERE v.VendorCreditItemID = id_;
+  RETURN QUERY SELECT id_;
+END $$;
+
+-- frmVendorCredits: "[LoadAllVendorInvoiceCredits]" @UserID -> every vendor credit.
+CREATE OR REPLACE FUNCTION LoadAllVendorInvoiceCredits(UserID integer) RETURNS SETOF APVendorCreditRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_vendorcreditrows() ORDER BY EntryDate DESC, VendorCreditID DESC $$;
+
+-- frmVendorCredits, invoice entry: "[LoadSpecificVendorInvoiceCredits]" @ClientID, @PayeeID, @PayeeType -> that payee's credits there.
+CREATE OR REPLACE FUNCTION LoadSpecificVendorInvoiceCredits(ClientID integer, PayeeID integer, PayeeType integer) RETURNS SETOF APVendorCreditRow
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ap_vendorcreditrows() r WHERE r.ClientID = $1 AND r.PayeeID = $2 AND r.PayeeType = $3 ORDER BY r.EntryDate, r.VendorCreditID
+$$;
+
+-- InvoiceLineItem.VendorCreditLineItemApplication: "[LoadVendorInvoiceCreditDetail]" @InvoiceLineItemID -> the credit applied to the line.
+CREATE OR REPLACE FUNCTION LoadVendorInvoiceCreditDetail(InvoiceLineItemID integer) RETURNS SETOF VendorCreditApplications
+LANGUAGE sql STABLE AS $$ SELECT v.* FROM VendorCreditApplications v WHERE v.InvoiceLineItemID = $1 AND NOT v.IsDeleted ORDER BY v.VendorCreditItemID $$;
+
+-- A payee that is neither vendor nor homeowner, as the payee lists read it.
+CREATE OR REPLACE FUNCTION ap_otherpayeerows() RETURNS TABLE (PayeeID integer, ClientID integer, ClientName varchar, PayeeName varchar, Name varchar,
+  Address1 varchar, Address2 varchar, City varchar, State varchar, Zip varchar, Country varchar, PayeeType integer)
+LANGUAGE sql STABLE AS $$
+  SELECT o.PayeeID, o.ClientID, c.ClientName, o.PayeeName, o.PayeeName, o.Address1, o.Address2, o.City, o.State, o.Zip, o.Country, 402
+  FROM OtherPayees o LEFT JOIN Clients c ON c.ClientID = o.ClientID WHERE NOT o.IsDeleted
+$$;
+
+-- frmVendors, frmVendorCredits, frmCDVendorClientAccountNumbers: "EXEC LoadAllOtherPayees" -> every other payee.
+CREATE OR REPLACE FUNCTION LoadAllOtherPayees() RETURNS TABLE (PayeeID integer, ClientID integer, ClientName varchar, PayeeName varchar, Name varchar,
+  Address1 varchar, Address2 varchar, City varchar, State varchar, Zip varchar, Country varchar, PayeeType integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_otherpayeerows() ORDER BY PayeeName $$;
+
+-- frmInvoiceEntry, frmVendorCredit: "EXEC LoadOtherPayees <ClientID>, 1" -> the association's other payees (and the shared ones).
+CREATE OR REPLACE FUNCTION LoadOtherPayees(ClientID integer, IncludeShared integer) RETURNS TABLE (PayeeID integer, ClientID integer, ClientName varchar,
+  PayeeName varchar, Name varchar, Address1 varchar, Address2 varchar, City varchar, State varchar, Zip varchar, Country varchar, PayeeType integer)
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ap_otherpayeerows() o WHERE o.ClientID = $1 OR (coalesce($2, 0) <> 0 AND o.ClientID = 0) ORDER BY o.PayeeName
+$$;
+
+-- Payee.Save, 060, 082: "SaveOtherPayee" @PayeeID, @PayeeType, @PayeeName, @ClientID, @Address1, @Address2,
+-- @City, @State, @Zip, @Country, @UserID, @IsDeleted -> NewID.
+CREATE OR REPLACE FUNCTION SaveOtherPayee(PayeeID integer, PayeeType integer, PayeeName text, ClientID integer, Address1 text, Address2 text,
+  City text, State text, Zip text, Country text, UserID integer, IsDeleted boolean) RETURNS TABLE (NewID integer)
+LANGUAGE plpgsql AS $$
+DECLARE id_ integer := $1;
+BEGIN
+  IF coalesce(id_, 0) <= 0 THEN INSERT INTO OtherPayees (ClientID, CreatedBy) VALUES (coalesce($4, 0), $11) RETURNING OtherPayees.PayeeID INTO id_; END IF;
+  UPDATE OtherPayees o SET PayeeName = $3, ClientID = coalesce($4, 0), Address1 = $5, Address2 = $6, City = $7, State = $8, Zip = $9, Country = $10,
+    IsDeleted = coalesce($12, false) WHERE o.PayeeID = id_;
+  RETURN QUERY SELECT id_;
+END $$;
+
+-- frmInvoiceEntry: "EXEC [LoadAPHomeowners] <ClientID>" -> the association's homeowner accounts as payees.
+CREATE OR REPLACE FUNCTION LoadAPHomeowners(ClientID integer) RETURNS TABLE (UnitAccountID integer, PayeeID integer, PayeeName varchar, AccountNumber varchar,
+  Address1 varchar, UnitNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT ua.UnitAccountID, ua.UnitAccountID, ap_payeename(13, ua.UnitAccountID), ua.AccountNumber, u.Address1, u.UnitNumber::varchar
+  FROM UnitAccounts ua JOIN Units u ON u.UnitID = ua.UnitID WHERE ua.ClientID = $1 ORDER BY ua.AccountNumber
+$$;

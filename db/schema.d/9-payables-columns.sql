@@ -162,3 +162,33 @@ ALTER TABLE VendorActivityTypes ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT N
 CREATE TABLE IF NOT EXISTS LinkVendorToActivityType (LinkID serial PRIMARY KEY);
 ALTER TABLE LinkVendorToActivityType ADD COLUMN IF NOT EXISTS VendorID integer NOT NULL DEFAULT 0;
 ALTER TABLE LinkVendorToActivityType ADD COLUMN IF NOT EXISTS ActivityTypeID integer NOT NULL DEFAULT 0;
+
+-- Vendor credits and what invoice lines they were applied to (SaveVendorCreditMemo, SaveVendorCreditApplication).
+CREATE TABLE IF NOT EXISTS VendorCreditMemos (VendorCreditID serial PRIMARY KEY);
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS ClientID integer NOT NULL DEFAULT 0;
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS PayeeType integer NOT NULL DEFAULT 0;
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS PayeeID integer NOT NULL DEFAULT 0;
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS Description text;
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS RefNumber varchar(50);
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS Amount numeric(19,4) NOT NULL DEFAULT 0;
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS PostToGLDate timestamp;
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS PostToGL boolean NOT NULL DEFAULT false;
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS EntryDate timestamp;
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS CreditGLAccountID integer NOT NULL DEFAULT 0;
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS DebitGLAccountID integer NOT NULL DEFAULT 0;
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS GLTransactionID integer NOT NULL DEFAULT 0;
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS CostCenterID integer NOT NULL DEFAULT 0;
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS Is1099Item boolean NOT NULL DEFAULT false;
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS VoidGLTransactionID integer NOT NULL DEFAULT 0;
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS CreatedBy integer;
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+CREATE TABLE IF NOT EXISTS VendorCreditApplications (VendorCreditItemID serial PRIMARY KEY);
+ALTER TABLE VendorCreditApplications ADD COLUMN IF NOT EXISTS VendorCreditID integer NOT NULL DEFAULT 0;
+ALTER TABLE VendorCreditApplications ADD COLUMN IF NOT EXISTS InvoiceID integer NOT NULL DEFAULT 0;
+ALTER TABLE VendorCreditApplications ADD COLUMN IF NOT EXISTS InvoiceLineItemID integer NOT NULL DEFAULT 0;
+ALTER TABLE VendorCreditApplications ADD COLUMN IF NOT EXISTS AppliedAmount numeric(19,4) NOT NULL DEFAULT 0;
+ALTER TABLE VendorCreditApplications ADD COLUMN IF NOT EXISTS CreatedBy integer;
+ALTER TABLE VendorCreditApplications ADD COLUMN IF NOT EXISTS ModifiedBy integer;
+ALTER TABLE VendorCreditApplications ADD COLUMN IF NOT EXISTS LastModified timestamp;
+ALTER TABLE VendorCreditApplications ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;

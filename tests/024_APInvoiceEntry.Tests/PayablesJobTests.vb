@@ -154,3 +154,49 @@ Public Class PayablesVendorJobTests
         Assert.Equal("2|Assigned", a.ItemID & "|" & a.AssignState.ToString())
     End Sub
 End Class
+
+' Vendor credits: a credit saved through the program's VendorCreditMemo, partly applied to an invoice
+' line (VendorCreditApplication), listed back for its payee as the vendor credits form lists it.
+Public Class PayablesVendorCreditJobTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Common_Objects.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+    End Sub
+
+    <Fact>
+    Public Sub ACreditAppliedInPart_IsListedForItsPayee_WithWhatRemainsOpen()
+        Dim d As CaliberData.Data = mDB.Data
+        Dim memo As New VendorCreditMemo(d.ConnectionString, d.URL, d.ConnectionType, 1)
+        memo.ClientID = 2
+        memo.PayeeType = AlmeVo.Enums.ObjectTypes.Vendor
+        memo.PayeeID = 2
+        memo.Amount = 80D
+        memo.Description = "Returned fixtures"
+        memo.EntryDate = New Date(2026, 2, 1)
+        memo.CreditGLAccountID = 17
+        memo.DebitGLAccountID = 13
+        Dim er As String = ""
+        Assert.True(memo.Save(er), er)
+        Dim app As New VendorCreditApplication(d.ConnectionString, d.URL, d.ConnectionType, 1)
+        app.CreditMemoID = memo.ID
+        app.InvoiceID = 2
+        app.LineItemID = 2
+        app.AppliedAmount = 30D
+        Assert.True(app.Save(er), er)
+
+        Dim ds As New DataSet
+        Dim p As OleDb.OleDbParameter() = {AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 2, "@ClientID", ParameterDirection.Input, 0),
+            AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 2, "@PayeeID", ParameterDirection.Input, 0),
+            AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, AlmeVo.Enums.ObjectTypes.Vendor, "@PayeeType", ParameterDirection.Input, 0)}
+        Assert.True(d.ExecuteSPFill("[LoadSpecificVendorInvoiceCredits]", p, "Credits", ds, er), er)
+        Dim row As DataRow = ds.Tables("Credits").Rows.Cast(Of DataRow).Single()
+        Dim back As New VendorCreditMemo(row, d.ConnectionString, d.URL, d.ConnectionType, 1)
+        Assert.Equal("Returned fixtures|80|Bright Spark Electric", back.Description & "|" & back.Amount.ToString("0.##") & "|" & back.PayeeName)
+        Assert.Equal(50D, CDec(row("OpenBalance")))
+    End Sub
+End Class
