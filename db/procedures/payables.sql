@@ -939,3 +939,86 @@ LANGUAGE sql STABLE AS $$
   SELECT ua.UnitAccountID, ua.UnitAccountID, ap_payeename(13, ua.UnitAccountID), ua.AccountNumber, u.Address1, u.UnitNumber::varchar
   FROM UnitAccounts ua JOIN Units u ON u.UnitID = ua.UnitID WHERE ua.ClientID = $1 ORDER BY ua.AccountNumber
 $$;
+
+-- ===== Memorized and recurring invoices =====
+
+-- frmRecurringInvoices, frmMemorizedInvoices: "EXEC LoadAllRecurringInvoices '<criteria>'": the caller hands
+-- the filter as SQL text (" AND (i.ClientID = 1 OR ...)", categories, last used, schedule), which runs
+-- against the recurring invoices i; T-SQL's ISNULL and dbo. in it are read as PostgreSQL's.
+CREATE OR REPLACE FUNCTION LoadAllRecurringInvoices(Criteria text) RETURNS TABLE (InvoiceID integer, ClientID integer, ClientName varchar,
+  IsRentalClient boolean, PayeeType integer, PayeeID integer, PayeeTypeName text, Payee varchar, RecurringDescription varchar, CategoryID integer,
+  Category varchar, InvoiceTotal numeric, InvoiceDate timestamp, SchFrequency integer, SchStartDate timestamp, SchEndType integer, SchEndDate timestamp)
+LANGUAGE plpgsql STABLE AS $$
+BEGIN
+  RETURN QUERY EXECUTE
+    'SELECT i.InvoiceID, i.ClientID, c.ClientName, false, i.PayeeType, i.PayeeID,
+       CASE i.PayeeType WHEN 14 THEN ''Vendor'' WHEN 402 THEN ''Other Payee'' WHEN 13 THEN ''Homeowner'' ELSE ''Employee'' END,
+       ap_payeename(i.PayeeType, i.PayeeID), i.RecurringDescription, i.RecInvCategoryID, rc.Category, i.Amount, i.InvoiceDate,
+       i.SchFrequency, i.SchStartDate, i.SchEndType, i.SchEndDate
+     FROM Invoices i LEFT JOIN Clients c ON c.ClientID = i.ClientID LEFT JOIN RecurringInvoiceCategories rc ON rc.CategoryID = i.RecInvCategoryID
+     WHERE i.Recurring AND NOT i.IsDeleted AND NOT i.Voided '
+    || replace(replace(coalesce($1, ''), 'ISNULL(', 'coalesce('), 'dbo.', '')
+    || ' ORDER BY c.ClientName, i.RecurringDescription';
+END $$;
+
+-- frmMemorizedInvoices: "EXEC GetRecurringInvoicesByUser <UserID>" -> the memorized invoices (as invoices).
+CREATE OR REPLACE FUNCTION GetRecurringInvoicesByUser(UserID integer) RETURNS SETOF APInvoiceRow
+LANGUAGE sql STABLE AS $$ SELECT r.* FROM ap_invoicerows(NULL) r WHERE r.Recurring AND NOT r.Voided ORDER BY r.ClientName, r.RecurringDescription $$;
+
+-- frmInvoiceEntry (memorized invoice picker): "EXEC FindRecurringInvoices <ClientID>, <PayeeType>, <PayeeID>".
+CREATE OR REPLACE FUNCTION FindRecurringInvoices(ClientID integer, PayeeType integer, PayeeID integer) RETURNS SETOF APInvoiceRow
+LANGUAGE sql STABLE AS $$
+  SELECT r.* FROM ap_invoicerows(NULL) r WHERE r.Recurring AND NOT r.Voided AND r.ClientID = $1 AND r.PayeeType = $2 AND r.PayeeID = $3
+  ORDER BY r.RecurringDescription
+$$;
+
+-- 060: "GetRecurringInvoices" @ClientID -> the association's memorized invoices.
+CREATE OR REPLACE FUNCTION GetRecurringInvoices(ClientID integer) RETURNS SETOF APInvoiceRow
+LANGUAGE sql STABLE AS $$ SELECT r.* FROM ap_invoicerows(NULL) r WHERE r.Recurring AND NOT r.Voided AND (coalesce($1, 0) = 0 OR r.ClientID = $1) $$;
+
+-- 060: "[GetRecurrenceByInvoiceID]" @InvoiceID -> the invoice's schedule.
+CREATE OR REPLACE FUNCTION GetRecurrenceByInvoiceID(InvoiceID integer) RETURNS TABLE (InvoiceID integer, Recurring boolean, UsePrevAmounts boolean,
+  RecInvCategoryID integer, SchFrequency integer, SchStartDate timestamp, SchEndType integer, SchEndDate timestamp, RecurringDescription varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT i.InvoiceID, i.Recurring, i.UsePrevAmounts, i.RecInvCategoryID, i.SchFrequency, i.SchStartDate, i.SchEndType, i.SchEndDate, i.RecurringDescription
+  FROM Invoices i WHERE i.InvoiceID = $1
+$$;
+
+-- 060 SaveRecurrenceCategory: "[SaveRecurrenceCategory]" @out_CategoryID (in/out), @in_CategoryName -> out_CategoryID.
+CREATE OR REPLACE FUNCTION SaveRecurrenceCategory(CategoryID integer, CategoryName text) RETURNS TABLE (out_CategoryID integer)
+LANGUAGE plpgsql AS $$
+DECLARE id_ integer := $1;
+BEGIN
+  IF coalesce(id_, 0) <= 0 THEN
+    INSERT INTO RecurringInvoiceCategories (Category) VALUES ($2) RETURNING RecurringInvoiceCategories.CategoryID INTO id_;
+  ELSE
+    UPDATE RecurringInvoiceCategories c SET Category = $2 WHERE c.CategoryID = id_;
+  END IF;
+  RETURN QUERY SELECT id_;
+END $$;
+
+-- 060 SaveRecurrence (frmMemorizedInvoices): "[SaveRecurrence]" name, category, invoice, frequency, start, end,
+-- use amounts, auto pay, deleted, user, @out_RecurrenceID (in/out) -> out_RecurrenceID.
+CREATE OR REPLACE FUNCTION SaveRecurrence(RecurrenceName text, CategoryID integer, InvoiceID integer, Frequency integer, StartDate timestamp,
+  EndDate timestamp, UseAmounts boolean, AutoPay boolean, IsDeleted boolean, UserID integer, RecurrenceID integer) RETURNS TABLE (out_RecurrenceID integer)
+LANGUAGE plpgsql AS $$
+DECLARE id_ integer := $11;
+BEGIN
+  IF coalesce(id_, 0) <= 0 THEN INSERT INTO Recurrence (CreatedBy) VALUES ($10) RETURNING Recurrence.RecurrenceID INTO id_; END IF;
+  UPDATE Recurrence r SET RecurrenceName = $1, CategoryID = coalesce($2, 0), InvoiceID = coalesce($3, 0), Frequency = coalesce($4, 0), StartDate = $5,
+    EndDate = $6, UseAmounts = coalesce($7, false), AutoPay = coalesce($8, false), IsDeleted = coalesce($9, false), ModifiedBy = $10, LastModified = LOCALTIMESTAMP
+  WHERE r.RecurrenceID = id_;
+  UPDATE Invoices i SET Recurring = NOT coalesce($9, false), RecurringDescription = $1, RecInvCategoryID = coalesce($2, 0), SchFrequency = coalesce($4, 0),
+    SchStartDate = $5, SchEndDate = $6, UsePrevAmounts = coalesce($7, false)
+  WHERE i.InvoiceID = $3;
+  RETURN QUERY SELECT id_;
+END $$;
+
+-- 060 SaveInvoiceRecurrence: @out_InvoiceRecurrenceID, @in_RecurrenceID, @in_InvoiceID, @in_AutoPaid, @in_IsDeleted,
+-- @in_UserID: links an invoice made from a memorized one -> out_InvoiceRecurrenceID.
+CREATE OR REPLACE FUNCTION SaveInvoiceRecurrence(RecurrenceID integer, InvoiceID integer, AutoPaid boolean, IsDeleted boolean, UserID integer)
+RETURNS TABLE (out_InvoiceRecurrenceID integer)
+LANGUAGE sql AS $$
+  INSERT INTO InvoiceRecurrence (RecurrenceID, InvoiceID, AutoPaid, IsDeleted, CreatedBy) VALUES ($1, $2, coalesce($3, false), coalesce($4, false), $5)
+  RETURNING InvoiceRecurrenceID
+$$;

@@ -2,7 +2,9 @@
 -- categories, insurance types, each association's invoice workflow and a vendor's policy. The
 -- tables the payables jobs fill are emptied first, so a reload starts clean.
 TRUNCATE APApprovals, LinkGLTransactionToInvoice, RecurringInvoiceCategories, InsuranceTypes, CDReports, PaymentWorkflowDefinitions,
-         OtherPayees, ApprovalOverrides, AcctTerms, VendorInsurance, Payments, LinkInvoiceToPayment, AppliedPaymentsAP RESTART IDENTITY;
+         OtherPayees, ApprovalOverrides, AcctTerms, VendorInsurance, Payments, LinkInvoiceToPayment, AppliedPaymentsAP, Recurrence,
+         InvoiceRecurrence, VendorCreditMemos, VendorCreditApplications, VendorContacts, Vendor1099, VendorActivityTypes,
+         LinkVendorToActivityType RESTART IDENTITY;
 
 INSERT INTO AcctTerms (AcctTerm, Days, IsDefault) VALUES ('Due on receipt', 0, false), ('Net 15', 15, false), ('Net 30', 30, true);
 INSERT INTO RecurringInvoiceCategories (Category) VALUES ('Utilities'), ('Landscaping'), ('Insurance');

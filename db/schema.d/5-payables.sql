@@ -79,3 +79,27 @@ CREATE TABLE IF NOT EXISTS PaymentWorkflowDefinitions (
   CreatedBy integer, DateCreated timestamp DEFAULT LOCALTIMESTAMP, LastModified timestamp, ModifiedBy integer,
   IsDeleted boolean NOT NULL DEFAULT false
 );
+
+-- A memorized invoice's schedule in the new AP process (SaveRecurrence, frmMemorizedInvoices), and the
+-- invoices made from it (SaveInvoiceRecurrence).
+CREATE TABLE IF NOT EXISTS Recurrence (
+  RecurrenceID serial PRIMARY KEY,
+  RecurrenceName varchar(255),
+  CategoryID integer NOT NULL DEFAULT 0,
+  InvoiceID integer NOT NULL DEFAULT 0,
+  Frequency integer NOT NULL DEFAULT 0,
+  StartDate timestamp, EndDate timestamp,
+  UseAmounts boolean NOT NULL DEFAULT false,
+  AutoPay boolean NOT NULL DEFAULT false,
+  CreatedBy integer, DateCreated timestamp DEFAULT LOCALTIMESTAMP, LastModified timestamp, ModifiedBy integer,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+CREATE TABLE IF NOT EXISTS InvoiceRecurrence (
+  InvoiceRecurrenceID serial PRIMARY KEY,
+  RecurrenceID integer NOT NULL DEFAULT 0,
+  InvoiceID integer NOT NULL DEFAULT 0,
+  AutoPaid boolean NOT NULL DEFAULT false,
+  CreatedBy integer, DateCreated timestamp DEFAULT LOCALTIMESTAMP,
+  IsDeleted boolean NOT NULL DEFAULT false
+);

@@ -116,6 +116,23 @@ Public Class PayablesInvoiceJobTests
         Assert.Equal(checks(0) + 1, checks(1))
         Assert.All(Reload(inv.InvoiceID).LineItems.Cast(Of InvoiceLineItem), Sub(l) Assert.Equal(0D, CDec(l.RemainingBalance)))
     End Sub
+    <Fact>
+    Public Sub AMemorizedInvoice_IsListedByTheRecurringInvoicesFilter_WithItsCategory()
+        Dim inv As Invoice = NewInvoice("PJ-500")
+        inv.Recurring = True
+        inv.RecInvCategoryID = 2
+        inv.SchFrequency = 3
+        Dim er As String = ""
+        Assert.True(inv.Save(er), er)
+        ' The description falls back to the first line's when none is given.
+        Assert.Equal("Mowing", inv.RecurringDescription)
+
+        ' The filter text as frmRecurringInvoices builds it for one association and one category.
+        Dim ds As New DataSet
+        Assert.True(mDB.Data.SelectFill("EXEC LoadAllRecurringInvoices " & AlmeVo.xNullFunctions.sNull(" AND (i.ClientID = 1) AND (i.RecInvCategoryID = 2)", 1), "Inv", ds, er), er)
+        Dim row As DataRow = ds.Tables("Inv").Rows.Cast(Of DataRow).Single(Function(r) CInt(r("InvoiceID")) = inv.InvoiceID)
+        Assert.Equal("Willow Creek HOA|Greenway Landscaping|Landscaping|345.5", row("ClientName") & "|" & row("Payee") & "|" & row("Category") & "|" & CDec(row("InvoiceTotal")).ToString("0.##"))
+    End Sub
 End Class
 
 ' Vendors (vendor management, add vendor): a vendor saved through the program's Vendor class with its
