@@ -21,7 +21,8 @@ INSERT INTO Divisions (Name) VALUES ('Springfield Office');
 
 -- Role 1: the management company's administrator, with every role property that the main window
 -- (SetMenusBasedOnRoles) and the forms check, but the limiting ones ("(limited)", "Division
--- Administrator"). Role 2: a community manager who may see an association's information and
+-- Administrator"); "Corporate Accounting Administrator", which the company object (MgmtCo) reads
+-- to turn on corporate accounting whatever the company's setting, is left to that setting. Role 2: a community manager who may see an association's information and
 -- vendors and change homeowner contacts and unit information only in part.
 INSERT INTO Roles (RoleName) VALUES ('Administrator'), ('Community Manager');
 INSERT INTO RoleProperties (RolePropertyName) VALUES
@@ -68,7 +69,6 @@ INSERT INTO RoleProperties (RolePropertyName) VALUES
   ('Client Transaction Accounts'),
   ('Client Vendors'),
   ('Closing Periods'),
-  ('Corporate Accounting Administrator'),
   ('Create Invoices'),
   ('Delete Account Documents'),
   ('Delete Action History'),
