@@ -68,12 +68,20 @@ namespace System.Data.OleDb
             return string.Concat(t.Select(x => x.Text));
         }
 
-        /// <summary>How a stored procedure call is sent: a set-returning function call with the input parameters in order.</summary>
+        /// <summary>How a stored procedure call is sent: a set-returning function call with the input parameters in order.
+        /// PostgreSQL takes at most 100 arguments: a call with more hands them over as one text array
+        /// (the function declares VARIADIC text[] and casts each element).</summary>
         public static string ProcedureCall(string name, string[] argumentNames, Func<string, bool> procedureExists)
         {
             var n = ProcedureName(name);
-            return procedureExists(n) ? "SELECT * FROM " + n + "(" + string.Join(", ", argumentNames) + ")" : EmptyResult;
+            if (!procedureExists(n)) return EmptyResult;
+            if (argumentNames.Length > MaxArguments)
+                return "SELECT * FROM " + n + "(VARIADIC ARRAY[" + string.Join(", ", argumentNames.Select(a => a + "::text")) + "])";
+            return "SELECT * FROM " + n + "(" + string.Join(", ", argumentNames) + ")";
         }
+
+        /// <summary>The most arguments a PostgreSQL function takes.</summary>
+        public const int MaxArguments = 100;
 
         /// <summary>The name as the database holds it: no brackets or dbo., lower case.</summary>
         public static string ProcedureName(string name)

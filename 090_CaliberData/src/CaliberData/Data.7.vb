@@ -234,6 +234,8 @@ Partial Public Class Data : Implements IDisposable
 							cmd.CommandTimeout = 800
 							cmd.CommandType = System.Data.CommandType.Text
 							cmd.Parameters.Clear()
+							' A text that marks its values with '?' gets them bound in order.
+							If parameters IsNot Nothing Then cmd.Parameters.AddRange(parameters.ToArray())
 							cmd.CommandText = SQL
 							cmd.ExecuteNonQuery()
 							If cn.State = ConnectionState.Open Then cn.Close()
