@@ -182,11 +182,6 @@ CREATE VIEW UnitDetail AS
           WHERE ua.UnitID = u.UnitID AND ua.IsCurrent AND NOT ua.IsDeleted ORDER BY ua.UnitAccountID DESC LIMIT 1) AS CurrentPrimaryOwnerDisplayName
   FROM Units u;
 
--- Unit(uID), UnitAccount.LoadUnit: "EXEC LoadUnit <UnitID>".
-CREATE OR REPLACE FUNCTION LoadUnit(p_UnitID integer) RETURNS SETOF UnitDetail
-LANGUAGE sql STABLE AS $$
-  SELECT * FROM UnitDetail u WHERE u.UnitID = $1
-$$;
 
 -- Unit.LoadFull: "EXEC LoadFull_Unit <UnitID>".
 CREATE OR REPLACE FUNCTION LoadFull_Unit(p_UnitID integer) RETURNS SETOF UnitDetail
@@ -222,11 +217,6 @@ LANGUAGE sql STABLE AS $$
   SELECT * FROM UnitAccountDetail ua WHERE ua.UnitAccountID = $1
 $$;
 
--- Unit.GetCurrentUnitAccount: the home's current account.
-CREATE OR REPLACE FUNCTION LoadCurrentUnitAccount(p_UnitID integer) RETURNS SETOF UnitAccountDetail
-LANGUAGE sql STABLE AS $$
-  SELECT * FROM UnitAccountDetail ua WHERE ua.UnitID = $1 AND ua.IsCurrent AND NOT ua.IsDeleted ORDER BY ua.StartDate DESC NULLS LAST, ua.UnitAccountID DESC LIMIT 1
-$$;
 
 -- frmOutputLedgers: "EXEC LoadAllUnitAccountsShort <ClientID>" -> the client's accounts for the range pickers.
 CREATE OR REPLACE FUNCTION LoadAllUnitAccountsShort(p_ClientID integer) RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, UnitID integer, GroupID integer,
@@ -397,11 +387,6 @@ LANGUAGE sql STABLE AS $$
   SELECT * FROM Banks b WHERE b.BankID = $1
 $$;
 
--- The bank lists: "EXEC LoadBanks" -> the banks not deleted.
-CREATE OR REPLACE FUNCTION LoadBanks() RETURNS SETOF Banks
-LANGUAGE sql STABLE AS $$
-  SELECT * FROM Banks b WHERE NOT coalesce(b.IsDeleted, false) ORDER BY b.Name
-$$;
 
 -- ===== AR transactions =====
 
