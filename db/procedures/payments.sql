@@ -4,6 +4,41 @@
 -- columns of the same name. Each is written from what its callers send and read. Loaded by
 -- db/setup.sh after db/schema.sql.
 
+-- (drop block) A reload replaces these functions whatever their earlier result columns were
+-- (CREATE OR REPLACE cannot change a result type): the ones of this file are dropped first.
+DO $$
+DECLARE f regprocedure;
+BEGIN
+  FOR f IN SELECT p.oid::regprocedure FROM pg_proc p JOIN pg_namespace n ON n.oid = p.pronamespace
+           WHERE n.nspname = current_schema() AND p.proname = ANY (ARRAY[
+             'checkachbatchpost', 'checkallowdepositreopen', 'cleanupsinglestepdelinquencies', 'clearachbatch', 'clearpositivepayfile', 'commitachbatch',
+             'createnewdepositregister', 'createpospayfile', 'deleteachdefinition', 'deletedefaultimportdefinitions', 'diag_fixoverapplicationsbyclient', 'getachopenbalancesbyclient',
+             'getachopenbalancesforprocessbyartransactionids', 'getallclientdelinquencystatuses', 'getalldelinquencyletterrecipients', 'getaraccountingbasisforclient', 'getbankdetailsfromlockboxcode', 'getbatchreport',
+             'getclientimportdetail', 'getcorrectpostingdateforcharge', 'getcountnotificationprocesses', 'getcurrentmostadvanceddelstageid', 'getdataforrentalownertransactions', 'getdefaultimportdefinitions',
+             'getdeleteddeposititems', 'getdelinquencyitemcharges', 'getisvalidlockboxbank', 'getlatefeeexceptionsbyclient', 'getmanualreasonid', 'getnextsplitlinkid',
+             'getonetimeachclientsperbank', 'getopendepositid2', 'getpositivepayfilecolumnsbyoutputtype', 'getpositivepayfileconfigbyoutputtype', 'getpositivepayfileconfigcolumnvaluereplacements', 'getunitaccountitemstoaddtodeposit',
+             'getvalidationbillingrecords', 'getvalidationfrequency', 'getvalidationpostingcodes', 'getvalidationpostingcodesbybank', 'loadachbatchitems', 'loadachdefinitions',
+             'loadallclientdelinquencyoverrides', 'loadallclientdelinquencyprocessess', 'loadalldelinquencystagefeeoverrides', 'loadalldelinquencystages', 'loadapplypaymentspostingcodes', 'loadartransactionsforexistingdelinquency',
+             'loadclientachdefinitions', 'loadclientachtransactionaccounts', 'loadclientcollectionpolicy', 'loadclientdelinquencyprocessess', 'loadclientdelinquencysettings', 'loadclientvalidationtransactionaccounts',
+             'loaddelinquencies', 'loaddelinquenciesunitaccount', 'loaddelinquency', 'loaddelinquencyactions', 'loaddelinquencyclientfeetypesettings', 'loaddelinquencyclients',
+             'loaddelinquencyclientsettings', 'loaddelinquencyfeetypes', 'loaddelinquencyopenprocessesbyclient', 'loaddelinquencypastpostings', 'loaddelinquencyprintbatches', 'loaddelinquencyprintbatchitems',
+             'loaddelinquencyprocessestoclosebyclient', 'loaddelinquencystage', 'loaddelinquencystagefeeoverrides', 'loaddelinquencystagemanualstatus', 'loaddelinquencysummarychargesmultiple', 'loaddelinquencysummarydocuments',
+             'loaddelinquencysummarynotes', 'loaddelinquencyvendors', 'loaddepositentrybatch', 'loaddeposits', 'loaddepositslipinfo', 'loaddepositslipsettings',
+             'loadgrouplockboxcodes', 'loadlastpaymentdatabyclientbytacct', 'loadlatefeeexceptions', 'loadlockboxverificationdatabyclient', 'loadlockboxverificationdatabyclient_priorownerswithbalanceonly', 'loadnonstandardachsettings',
+             'loadopenbalancesbyclienttodate', 'loadopenchargesbyunitaccount', 'loadopendelinquencychargesbyclientandpc', 'loadopendelinquencychargesbyclientshort', 'loadopendelinquencychargesbyunitaccount', 'loadopendepositsformultiple',
+             'loadpaymentsforpositivepayoutput', 'loadpendingachbatches', 'loadpendingachpaymentbatches', 'loadpostinginfobyacctnumandlockboxcode', 'loadprimarypaymentpostingcodeforclient', 'loadrentalgrouprentpostingcodes',
+             'loadrentalgrouprentpostingcodesbyclient', 'loadunappliedpayments', 'loadunitaccountautoapplydebits', 'loadunitaccountautoapplydebitsbyclient', 'loadunitaccountautoapplydebitsbyunitaccount', 'loadunitaccountpayments',
+             'loadunitaccountpaymentsbyclient', 'loadunitaccountpaymentsbyclientbyartid', 'migratedeposititem', 'payments_ach_batches', 'payments_delinquency_rows', 'payments_deposit_rows',
+             'payments_lockbox_codes', 'payments_open_charges', 'payments_open_debits', 'payments_open_deposits', 'payments_open_items', 'payments_open_payments',
+             'payments_owner_name', 'payments_unitaccount_by_number', 'payments_validation_rows', 'reloaddelinquency', 'reloaddelinquencysummary', 'reopendeposititem',
+             'report_securitydeposits', 'reports_depositlisting', 'saveclientcollectionpolicy', 'savedefaultimportdefinition', 'savedelinquency', 'savedelinquencyprintbatch',
+             'savedelinquencyprintbatchitem', 'savemanualprocessreason', 'savepospayitem', 'sched_quavenopositivepay', 'setdelinquencywebaccessbyunitaccount', 'setquavenopospay',
+             'superadvancedelinquency', 'unitaccountachcount', 'updatestagedisplayorder']) LOOP
+    EXECUTE 'DROP FUNCTION ' || f || ' CASCADE';
+  END LOOP;
+END $$;
+-- (end of drop block)
+
 -- ===================================================================== deposits
 
 -- frmSelectOpenDepositRegister / frmDepositsViewer (New): opens a new deposit register for the
@@ -817,10 +852,10 @@ $$;
 CREATE OR REPLACE FUNCTION LoadDelinquency(p_delinquencyid integer, p_clientid integer)
 RETURNS TABLE (DelinquencyID integer, ClientID integer, GroupID integer, UnitID integer, UnitAccountID integer, ProcessID integer, ProcessName varchar,
                StageID integer, TAcctID integer, DelinquencyDate timestamp, AsOfDate timestamp, NextActionDate timestamp, Closed integer, VendorID integer,
-               ManualProcessOnly boolean, ManualReasonID integer, ManualProcessReason integer, IsDeleted boolean)
+               ManualProcessOnly boolean, ManualReasonID integer, ManualProcessReason varchar, IsDeleted boolean)
 LANGUAGE sql AS $$
   SELECT r.DelinquencyID, r.ClientID, r.GroupID, r.UnitID, r.UnitAccountID, r.ProcessID, r.ProcessName, r.StageID, r.TAcctID, r.DelinquencyDate, r.AsOfDate,
-         r.NextActionDate, r.Closed, r.VendorID, r.ManualProcessOnly, r.ManualReasonID, r.ManualReasonID, r.IsDeleted
+         r.NextActionDate, r.Closed, r.VendorID, r.ManualProcessOnly, r.ManualReasonID, r.ManualProcessReason, r.IsDeleted
   FROM payments_delinquency_rows() r WHERE r.DelinquencyID = p_delinquencyid;
 $$;
 
@@ -1188,7 +1223,7 @@ RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer,
                IsCurrent boolean, DelinquencyID integer, IsInterest boolean)
 LANGUAGE plpgsql AS $$
 BEGIN
-  RETURN QUERY EXECUTE 'SELECT t.* FROM payments_open_charges($1, NULL, $2, $3) t WHERE ' || COALESCE(NULLIF(trim(p_pcfilter), ''), 'true') || CASE WHEN p_pcfilter LIKE '%(%' AND p_pcfilter NOT LIKE '%)%' THEN ')' ELSE '' END
+  RETURN QUERY EXECUTE 'SELECT t.* FROM payments_open_charges($1, NULL, $2, $3) t WHERE ' || COALESCE(NULLIF(trim(p_pcfilter), ''), 'true')
     USING p_clientid, p_from, p_to;
 END $$;
 

@@ -17,6 +17,8 @@ Public Class PaymentsJobTests
         Common_Objects.Globals.DT = mDB.Data
         SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
         Caliber.Globals.gDepositSettings = New Common_Objects.DepositSettings()
+        ' The delinquency part keeps its own data object (Delinquency.Globals.DT).
+        GetType(Delinquency.Delinquency).Assembly.GetType("Delinquency.Globals").GetField("_mDT", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, mDB.Data)
     End Sub
 
     Private Sub Exec(sql As String)
@@ -57,6 +59,45 @@ Public Class PaymentsJobTests
                     End Using
                 End Sub)
         Assert.True(newID > 0)
+    End Sub
+
+    ' Account delinquencies: a delinquency saved by the program's Delinquency class is read back
+    ' by the load the delinquency form and viewer use, on its process's first stage.
+    <Fact>
+    Public Sub Delinquency_SavedByItsClass_IsReadBackByTheDelinquencyLoad()
+        Exec("DELETE FROM Delinquencies; DELETE FROM DelinquencyStages WHERE ProcessID = 901; DELETE FROM DelinquencyProcesses WHERE ProcessID = 901; " &
+             "INSERT INTO DelinquencyProcesses (ProcessID, ProcessName) VALUES (901, 'Standard Collections'); " &
+             "INSERT INTO DelinquencyStages (StageID, ProcessID, StageName, DisplayOrder) VALUES (9012, 901, 'Demand Letter', 2), (9011, 901, 'Reminder', 1)")
+        Dim del As New Delinquency.Delinquency(0, 0) With {.ClientID = 1, .UnitID = 2, .UnitAccountID = 2, .ProcessID = 901,
+                                                           .DelinquencyDate = New Date(2026, 3, 1), .AsOfDate = New Date(2026, 3, 1), .Description = "Dues unpaid"}
+        Dim er As String = ""
+        Assert.True(del.Save(er), er)
+        Assert.True(del.DelinquencyID > 0)
+
+        Dim ds As New DataSet
+        Assert.True(mDB.Data.SelectFill("EXEC LoadDelinquency " & del.DelinquencyID & ", 1", "D", ds, er), er)
+        Dim back As New Delinquency.Delinquency(Assert.Single(ds.Tables("D").Rows.Cast(Of DataRow)))
+        Assert.Equal("2|901|Standard Collections|2026-03-01|False", back.UnitAccountID & "|" & back.ProcessID & "|" & back.ProcessName & "|" & back.DelinquencyDate.ToString("yyyy-MM-dd") & "|" & back.Closed)
+        Assert.Equal(9011, CInt(Scalar("SELECT StageID FROM Delinquencies WHERE DelinquencyID = " & del.DelinquencyID)))
+    End Sub
+
+    ' Collection policy (frmCollectionPolicy): the text saved by the form is what the form shows
+    ' when it opens again for the client.
+    <Fact>
+    Public Sub CollectionPolicy_SavedByTheForm_IsShownWhenItOpensAgain()
+        Exec("UPDATE Clients SET CollectionPolicy = NULL WHERE ClientID = 1")
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmCollectionPolicy(1)
+                        Dim box = CType(GetType(Caliber.frmCollectionPolicy).GetField("_TextBox1", Any).GetValue(f), Control)
+                        Assert.Equal("", box.Text)
+                        box.Text = "Accounts 30 days late receive a reminder."
+                        Invoke(f, "btnSave_Click")
+                        Assert.Equal(DialogResult.OK, f.DialogResult)
+                    End Using
+                    Using f As New Caliber.frmCollectionPolicy(1)
+                        Assert.Equal("Accounts 30 days late receive a reminder.", CType(GetType(Caliber.frmCollectionPolicy).GetField("_TextBox1", Any).GetValue(f), Control).Text)
+                    End Using
+                End Sub)
     End Sub
 
 End Class
