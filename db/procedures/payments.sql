@@ -216,15 +216,17 @@ RETURNS TABLE (ReportHTML text) LANGUAGE sql AS $$
   FROM LoadDepositEntryBatch(p_gltransactionid) b;
 $$;
 
--- 089 DepositList: the GL entries into a bank GL account between two dates, with the home they came from.
+-- 089 DepositList: the GL entries into a bank GL account between two dates (a deposit, a debit, shows
+-- as a negative amount, which the report turns), with the home its AR transaction came from.
 CREATE OR REPLACE FUNCTION REPORTS_DepositListing(p_accountid integer, p_startdate timestamp, p_enddate timestamp)
 RETURNS TABLE (GLID integer, PostingDate timestamp, RefNumber varchar, Reversal integer, Amount numeric(19,4), DisplayName varchar, UnitNumber varchar, LotNumber integer)
 LANGUAGE sql AS $$
-  SELECT g.GLID, g.PostingDate, g.RefNumber, CASE WHEN COALESCE(g.Reversal, false) THEN 1 ELSE 0 END, g.Amount,
-         COALESCE((SELECT ct.FirstName || ' ' || ct.LastName FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID
-                   WHERE l.UnitAccountID = g.UnitAccountID ORDER BY ct.ContactID LIMIT 1), g.Description),
-         u.UnitNumber, u.LotNumber
-  FROM GeneralLedger g LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = g.UnitAccountID LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  SELECT g.GLID, g.PostingDate, t.RefNumber, CASE WHEN COALESCE(t.ReversalID, 0) <> 0 THEN 1 ELSE 0 END,
+         CASE WHEN g.Debit THEN -g.Amount ELSE g.Amount END,
+         COALESCE(payments_owner_name(t.UnitAccountID), g.Description), u.UnitNumber, u.LotNumber
+  FROM GeneralLedger g
+  LEFT JOIN LATERAL (SELECT x.* FROM ARTransactions x WHERE x.GLTransactionID = g.TransactionID ORDER BY x.ARTransactionID LIMIT 1) t ON true
+  LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID LEFT JOIN Units u ON u.UnitID = ua.UnitID
   WHERE g.AccountID = p_accountid AND g.PostingDate BETWEEN p_startdate AND p_enddate AND NOT COALESCE(g.IsDeleted, false)
   ORDER BY g.PostingDate, g.GLID;
 $$;
@@ -279,7 +281,10 @@ $$;
 CREATE OR REPLACE FUNCTION payments_lockbox_codes()
 RETURNS TABLE (PostingCodeID integer, ClientID integer, LockboxCode varchar, PostingCode varchar, TAcctID integer, AccountID integer, BankID integer)
 LANGUAGE sql AS $$
-  SELECT pc.PostingCodeID, pc.ClientID, pc.LockboxCode, pc.PostingCode, pc.TAcctID, pc.DebitGLAcctID, a.BankID
+  SELECT pc.PostingCodeID, pc.ClientID, pc.LockboxCode, pc.PostingCode,
+         COALESCE(pc.TAcctID, (SELECT l.TAcctID FROM LinkClientToTransactionAccount l WHERE l.ClientID = pc.ClientID AND NOT COALESCE(l.IsDeleted, false)
+                               ORDER BY COALESCE(l.IsDefault, false) DESC, l.TAcctID LIMIT 1)),
+         pc.DebitGLAcctID, a.BankID
   FROM PostingCodes pc LEFT JOIN Accounts a ON a.AccountID = pc.DebitGLAcctID
   WHERE COALESCE(pc.LockBoxFlag, false) AND COALESCE(pc.LockboxCode, '') <> '' AND NOT COALESCE(pc.IsDeleted, false);
 $$;
@@ -345,9 +350,10 @@ $$;
 CREATE OR REPLACE FUNCTION LoadClientValidationTransactionAccounts(p_clientid integer)
 RETURNS TABLE (ClientID integer, SystemTAcctID integer, TAcctID integer, TAcctName varchar)
 LANGUAGE sql AS $$
-  SELECT ta.ClientID, ta.TAcctID, ta.TAcctID, ta.TAcctName FROM TransactionAccounts ta
-  WHERE ta.ClientID = p_clientid AND NOT COALESCE(ta.IsDeleted, false)
-  ORDER BY COALESCE(ta.IsDefault, false) DESC, ta.TAcctID;
+  SELECT l.ClientID, ta.TAcctID, ta.TAcctID, ta.TAcctName
+  FROM LinkClientToTransactionAccount l JOIN TransactionAccounts ta ON ta.TAcctID = l.TAcctID
+  WHERE l.ClientID = p_clientid AND NOT COALESCE(l.IsDeleted, false) AND NOT COALESCE(ta.IsDeleted, false)
+  ORDER BY COALESCE(l.IsDefault, false) DESC, ta.TAcctID;
 $$;
 
 -- 070 LockboxValidationFile: one row per homeowner account of a client with its owners, address,
@@ -438,7 +444,7 @@ LANGUAGE sql AS $$
          COALESCE(t.ARBasis, c.ARBasis), COALESCE(t.IsInterest, false), COALESCE(ua.IsCurrent, true), NULL::timestamp
   FROM ARTransactions t LEFT JOIN PostingCodes pc ON pc.PostingCodeID = t.PostingCodeID
   LEFT JOIN Clients c ON c.ClientID = t.ClientID LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID
-  WHERE NOT COALESCE(t.Reversed, false) AND NOT COALESCE(t.IsDeleted, false) AND t.ReversalID IS NULL;
+  WHERE NOT COALESCE(t.Reversed, false) AND NOT COALESCE(t.IsDeleted, false) AND COALESCE(t.ReversalID, 0) = 0;
 $$;
 
 -- 070 ARAutomation: open payments (Amount: what is left to apply, negative) of a homeowner account,
@@ -602,16 +608,16 @@ CREATE OR REPLACE FUNCTION LoadACHDefinitions(p_unitaccountid integer)
 RETURNS TABLE (ACHDefinitionID integer, UnitAccountID integer, Name varchar, ContactID integer, AccountType integer, RoutingNumber varchar, AccountNumber varchar,
                IsActive boolean, BankName varchar, IsApiUser boolean, UserName varchar, CreatedBy integer)
 LANGUAGE sql AS $$
-  SELECT d.ACHDefinitionID, d.UnitAccountID, d.Name, d.ContactID, d.AccountType, d.RoutingNumber, d.AccountNumber, COALESCE(d.IsActive, true),
+  SELECT d.ACHDefID, d.UnitAccountID, COALESCE(d.Name, d.NameOnAccount), d.ContactID, d.AccountType, d.RoutingNumber, d.AccountNumber, COALESCE(d.IsActive, true),
          d.BankName, COALESCE(d.IsApiUser, false), d.UserName, d.CreatedBy
-  FROM ACHDefinitions d WHERE d.UnitAccountID = p_unitaccountid AND NOT COALESCE(d.IsDeleted, false) ORDER BY d.Name, d.ACHDefinitionID;
+  FROM ACHDefinitions d WHERE d.UnitAccountID = p_unitaccountid AND NOT COALESCE(d.IsDeleted, false) ORDER BY 3, d.ACHDefID;
 $$;
 
 -- frmACHDefinitions (Delete): the definition and its payment plans leave the lists.
 CREATE OR REPLACE FUNCTION DeleteACHDefinition(p_achdefinitionid integer, p_userid integer)
 RETURNS void LANGUAGE sql AS $$
-  UPDATE ACHPaymentPlans SET IsDeleted = true, IsActive = false WHERE ACHDefinitionID = p_achdefinitionid;
-  UPDATE ACHDefinitions SET IsDeleted = true, IsActive = false, LastModified = LOCALTIMESTAMP, ModifiedBy = p_userid WHERE ACHDefinitionID = p_achdefinitionid;
+  UPDATE ACHPaymentPlans SET IsDeleted = true, IsActive = false WHERE ACHDefID = p_achdefinitionid;
+  UPDATE ACHDefinitions SET IsDeleted = true, IsActive = false, LastModified = LOCALTIMESTAMP, ModifiedBy = p_userid WHERE ACHDefID = p_achdefinitionid;
 $$;
 
 -- frmRefund: how many active ACH definitions a homeowner account has.
@@ -624,17 +630,18 @@ $$;
 CREATE OR REPLACE FUNCTION LoadClientACHTransactionAccounts(p_clientid integer)
 RETURNS TABLE (TAcctID integer, TAcctName varchar, ClientID integer)
 LANGUAGE sql AS $$
-  SELECT ta.TAcctID, ta.TAcctName, ta.ClientID FROM TransactionAccounts ta
-  WHERE (ta.ClientID = p_clientid OR ta.ClientID IS NULL OR ta.ClientID = 0) AND NOT COALESCE(ta.IsDeleted, false) ORDER BY ta.TAcctID;
+  SELECT ta.TAcctID, ta.TAcctName, l.ClientID
+  FROM LinkClientToTransactionAccount l JOIN TransactionAccounts ta ON ta.TAcctID = l.TAcctID
+  WHERE l.ClientID = p_clientid AND NOT COALESCE(l.IsDeleted, false) AND NOT COALESCE(ta.IsDeleted, false) ORDER BY ta.TAcctID;
 $$;
 
 -- 070 ClientCouponOutput: the homeowner accounts of a client on active ACH on a date (left off coupons).
 CREATE OR REPLACE FUNCTION LoadClientACHDefinitions(p_clientid integer, p_validdate timestamp)
 RETURNS TABLE (UnitAccountID integer, ACHDefinitionID integer, ACHPaymentPlanID integer, PostingCodeID integer, TAcctID integer)
 LANGUAGE sql AS $$
-  SELECT d.UnitAccountID, d.ACHDefinitionID, p.ACHPaymentPlanID, p.PostingCodeID, p.TAcctID
+  SELECT d.UnitAccountID, d.ACHDefID, p.PaymentPlanID, p.PostingCodeID, p.TAcctID
   FROM ACHDefinitions d JOIN UnitAccounts ua ON ua.UnitAccountID = d.UnitAccountID
-  JOIN ACHPaymentPlans p ON p.ACHDefinitionID = d.ACHDefinitionID AND COALESCE(p.IsActive, true) AND NOT COALESCE(p.IsDeleted, false)
+  JOIN ACHPaymentPlans p ON p.ACHDefID = d.ACHDefID AND COALESCE(p.IsActive, true) AND NOT COALESCE(p.IsDeleted, false)
   WHERE ua.ClientID = p_clientid AND COALESCE(d.IsActive, true) AND NOT COALESCE(d.IsDeleted, false)
     AND (p_validdate IS NULL OR (COALESCE(p.StartDate, p_validdate) <= p_validdate AND COALESCE(p.EndDate, p_validdate) >= p_validdate))
   ORDER BY d.UnitAccountID;
@@ -988,7 +995,7 @@ CREATE OR REPLACE FUNCTION LoadDelinquencySummaryNotes(p_where text)
 RETURNS TABLE (NoteID integer, "Note" text, "Date" timestamp, DelinquencyID integer)
 LANGUAGE plpgsql AS $$
 BEGIN
-  RETURN QUERY EXECUTE 'SELECT a.DelinquencyActionID, a.Action, a.ActionDate, d.DelinquencyID FROM DelinquencyActions a
+  RETURN QUERY EXECUTE 'SELECT a.DelinquencyActionID, a.Action::text, a.ActionDate, d.DelinquencyID FROM DelinquencyActions a
      JOIN Delinquencies d ON d.DelinquencyID = a.DelinquencyID WHERE NOT COALESCE(a.IsDeleted, false) AND (' || COALESCE(NULLIF(p_where, ''), 'true') || ') ORDER BY a.ActionDate';
 END $$;
 

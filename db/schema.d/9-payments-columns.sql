@@ -52,6 +52,10 @@ ALTER TABLE ARTransactions ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT fa
 CREATE TABLE IF NOT EXISTS TransactionAccounts (TAcctID serial PRIMARY KEY);
 ALTER TABLE TransactionAccounts ADD COLUMN IF NOT EXISTS TAcctName varchar(100);
 ALTER TABLE TransactionAccounts ADD COLUMN IF NOT EXISTS SecDeposit boolean DEFAULT false;
+CREATE TABLE IF NOT EXISTS LinkClientToTransactionAccount (ClientID integer NOT NULL);
+ALTER TABLE LinkClientToTransactionAccount ADD COLUMN IF NOT EXISTS TAcctID integer;
+ALTER TABLE LinkClientToTransactionAccount ADD COLUMN IF NOT EXISTS IsDefault boolean DEFAULT false;
+ALTER TABLE LinkClientToTransactionAccount ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT false;
 
 CREATE TABLE IF NOT EXISTS PostingCodes (PostingCodeID serial PRIMARY KEY);
 ALTER TABLE PostingCodes ADD COLUMN IF NOT EXISTS ClientID integer;
@@ -63,14 +67,12 @@ ALTER TABLE CostCenters ADD COLUMN IF NOT EXISTS CostCenterName varchar(100);
 
 CREATE TABLE IF NOT EXISTS GeneralLedger (GLID serial PRIMARY KEY);
 ALTER TABLE GeneralLedger ADD COLUMN IF NOT EXISTS AccountID integer;
-ALTER TABLE GeneralLedger ADD COLUMN IF NOT EXISTS GLTransactionID integer;
 ALTER TABLE GeneralLedger ADD COLUMN IF NOT EXISTS ClientID integer;
-ALTER TABLE GeneralLedger ADD COLUMN IF NOT EXISTS UnitAccountID integer;
 ALTER TABLE GeneralLedger ADD COLUMN IF NOT EXISTS PostingDate timestamp;
 ALTER TABLE GeneralLedger ADD COLUMN IF NOT EXISTS Amount numeric(19,4) DEFAULT 0;
-ALTER TABLE GeneralLedger ADD COLUMN IF NOT EXISTS RefNumber varchar(50);
+ALTER TABLE GeneralLedger ADD COLUMN IF NOT EXISTS TransactionID integer;
+ALTER TABLE GeneralLedger ADD COLUMN IF NOT EXISTS Debit boolean DEFAULT true;
 ALTER TABLE GeneralLedger ADD COLUMN IF NOT EXISTS Description varchar(255);
-ALTER TABLE GeneralLedger ADD COLUMN IF NOT EXISTS Reversal boolean DEFAULT false;
 ALTER TABLE GeneralLedger ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT false;
 ALTER TABLE PostingCodes ADD COLUMN IF NOT EXISTS Type integer DEFAULT 0;
 ALTER TABLE PostingCodes ADD COLUMN IF NOT EXISTS LockBoxFlag boolean DEFAULT false;
@@ -85,8 +87,6 @@ ALTER TABLE PostingCodes ADD COLUMN IF NOT EXISTS CostCenterID integer;
 ALTER TABLE PostingCodes ADD COLUMN IF NOT EXISTS TAcctID integer;
 ALTER TABLE PostingCodes ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT false;
 
-ALTER TABLE TransactionAccounts ADD COLUMN IF NOT EXISTS ClientID integer;
-ALTER TABLE TransactionAccounts ADD COLUMN IF NOT EXISTS IsDefault boolean DEFAULT false;
 ALTER TABLE TransactionAccounts ADD COLUMN IF NOT EXISTS InterestBearing boolean DEFAULT false;
 ALTER TABLE TransactionAccounts ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT false;
 
@@ -145,11 +145,12 @@ ALTER TABLE PostingCodes ADD COLUMN IF NOT EXISTS IsPrimaryPayment boolean DEFAU
 ALTER TABLE UnitAccounts ADD COLUMN IF NOT EXISTS OnHold boolean DEFAULT false;
 ALTER TABLE UnitAccounts ADD COLUMN IF NOT EXISTS RentalIdentifier varchar(50);
 ALTER TABLE AppliedPayments ADD COLUMN IF NOT EXISTS RentalARTransactionID integer;
-CREATE TABLE IF NOT EXISTS ACHDefinitions (ACHDefinitionID serial PRIMARY KEY);
+CREATE TABLE IF NOT EXISTS ACHDefinitions (ACHDefID serial PRIMARY KEY);
 ALTER TABLE ACHDefinitions ADD COLUMN IF NOT EXISTS UnitAccountID integer;
 ALTER TABLE ACHDefinitions ADD COLUMN IF NOT EXISTS Name varchar(100);
 ALTER TABLE ACHDefinitions ADD COLUMN IF NOT EXISTS ContactID integer;
 ALTER TABLE ACHDefinitions ADD COLUMN IF NOT EXISTS AccountType integer;
+ALTER TABLE ACHDefinitions ADD COLUMN IF NOT EXISTS NameOnAccount varchar(100);
 ALTER TABLE ACHDefinitions ADD COLUMN IF NOT EXISTS RoutingNumber varchar(100);
 ALTER TABLE ACHDefinitions ADD COLUMN IF NOT EXISTS AccountNumber varchar(100);
 ALTER TABLE ACHDefinitions ADD COLUMN IF NOT EXISTS BankName varchar(100);
@@ -161,8 +162,8 @@ ALTER TABLE ACHDefinitions ADD COLUMN IF NOT EXISTS LastModified timestamp;
 ALTER TABLE ACHDefinitions ADD COLUMN IF NOT EXISTS ModifiedBy integer;
 ALTER TABLE ACHDefinitions ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT false;
 
-CREATE TABLE IF NOT EXISTS ACHPaymentPlans (ACHPaymentPlanID serial PRIMARY KEY);
-ALTER TABLE ACHPaymentPlans ADD COLUMN IF NOT EXISTS ACHDefinitionID integer;
+CREATE TABLE IF NOT EXISTS ACHPaymentPlans (PaymentPlanID serial PRIMARY KEY);
+ALTER TABLE ACHPaymentPlans ADD COLUMN IF NOT EXISTS ACHDefID integer;
 ALTER TABLE ACHPaymentPlans ADD COLUMN IF NOT EXISTS UnitAccountID integer;
 ALTER TABLE ACHPaymentPlans ADD COLUMN IF NOT EXISTS Name varchar(100);
 ALTER TABLE ACHPaymentPlans ADD COLUMN IF NOT EXISTS PaymentPlanType integer;
