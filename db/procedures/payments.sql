@@ -12,28 +12,30 @@ BEGIN
   FOR f IN SELECT p.oid::regprocedure FROM pg_proc p JOIN pg_namespace n ON n.oid = p.pronamespace
            WHERE n.nspname = current_schema() AND p.proname = ANY (ARRAY[
              'checkachbatchpost', 'checkallowdepositreopen', 'cleanupsinglestepdelinquencies', 'clearachbatch', 'clearpositivepayfile', 'commitachbatch',
-             'createnewdepositregister', 'createpospayfile', 'deleteachdefinition', 'deletedefaultimportdefinitions', 'diag_fixoverapplicationsbyclient', 'getachopenbalancesbyclient',
-             'getachopenbalancesforprocessbyartransactionids', 'getallclientdelinquencystatuses', 'getalldelinquencyletterrecipients', 'getaraccountingbasisforclient', 'getbankdetailsfromlockboxcode', 'getbatchreport',
-             'getclientimportdetail', 'getcorrectpostingdateforcharge', 'getcountnotificationprocesses', 'getcurrentmostadvanceddelstageid', 'getdataforrentalownertransactions', 'getdefaultimportdefinitions',
-             'getdeleteddeposititems', 'getdelinquencyitemcharges', 'getisvalidlockboxbank', 'getlatefeeexceptionsbyclient', 'getmanualreasonid', 'getnextsplitlinkid',
-             'getonetimeachclientsperbank', 'getopendepositid2', 'getpositivepayfilecolumnsbyoutputtype', 'getpositivepayfileconfigbyoutputtype', 'getpositivepayfileconfigcolumnvaluereplacements', 'getunitaccountitemstoaddtodeposit',
-             'getvalidationbillingrecords', 'getvalidationfrequency', 'getvalidationpostingcodes', 'getvalidationpostingcodesbybank', 'loadachbatchitems', 'loadachdefinitions',
-             'loadallclientdelinquencyoverrides', 'loadallclientdelinquencyprocessess', 'loadalldelinquencystagefeeoverrides', 'loadalldelinquencystages', 'loadapplypaymentspostingcodes', 'loadartransactionsforexistingdelinquency',
-             'loadclientachdefinitions', 'loadclientachtransactionaccounts', 'loadclientcollectionpolicy', 'loadclientdelinquencyprocessess', 'loadclientdelinquencysettings', 'loadclientvalidationtransactionaccounts',
+             'createnewdepositregister', 'createpospayfile', 'deleteachdefinition', 'deletedefaultimportdefinitions', 'deleteinterestrunprocess', 'diag_fixoverapplicationsbyclient',
+             'getachopenbalancesbyclient', 'getachopenbalancesforprocessbyartransactionids', 'getallclientdelinquencystatuses', 'getalldelinquencyletterrecipients', 'getaraccountingbasisforclient', 'getbankdetailsfromlockboxcode',
+             'getbatchreport', 'getclientimportdetail', 'getcorrectpostingdateforcharge', 'getcountnotificationprocesses', 'getcurrentmostadvanceddelstageid', 'getdataforrentalownertransactions',
+             'getdefaultimportdefinitions', 'getdeleteddeposititems', 'getdelinquencyitemcharges', 'getisvalidlockboxbank', 'getlatefeeexceptionsbyclient', 'getlinkedpostingcodesbyip',
+             'getlinkedpostingcodesbylfp', 'getmanualreasonid', 'getnextbatchid', 'getnextsplitlinkid', 'getonetimeachclientsperbank', 'getopendepositid2',
+             'getpositivepayfilecolumnsbyoutputtype', 'getpositivepayfileconfigbyoutputtype', 'getpositivepayfileconfigcolumnvaluereplacements', 'getunitaccountitemstoaddtodeposit', 'getvalidationbillingrecords', 'getvalidationfrequency',
+             'getvalidationpostingcodes', 'getvalidationpostingcodesbybank', 'loadachbatchitems', 'loadachdefinitions', 'loadallclientdelinquencyoverrides', 'loadallclientdelinquencyprocessess',
+             'loadalldelinquencystagefeeoverrides', 'loadalldelinquencystages', 'loadappliedpaymentsforopencharges', 'loadapplypaymentspostingcodes', 'loadartransactionsforexistingdelinquency', 'loadclientachdefinitions',
+             'loadclientachtransactionaccounts', 'loadclientcollectionpolicy', 'loadclientdelinquencyprocessess', 'loadclientdelinquencysettings', 'loadclientprocessoverrides', 'loadclientvalidationtransactionaccounts',
              'loaddelinquencies', 'loaddelinquenciesunitaccount', 'loaddelinquency', 'loaddelinquencyactions', 'loaddelinquencyclientfeetypesettings', 'loaddelinquencyclients',
              'loaddelinquencyclientsettings', 'loaddelinquencyfeetypes', 'loaddelinquencyopenprocessesbyclient', 'loaddelinquencypastpostings', 'loaddelinquencyprintbatches', 'loaddelinquencyprintbatchitems',
              'loaddelinquencyprocessestoclosebyclient', 'loaddelinquencystage', 'loaddelinquencystagefeeoverrides', 'loaddelinquencystagemanualstatus', 'loaddelinquencysummarychargesmultiple', 'loaddelinquencysummarydocuments',
              'loaddelinquencysummarynotes', 'loaddelinquencyvendors', 'loaddepositentrybatch', 'loaddeposits', 'loaddepositslipinfo', 'loaddepositslipsettings',
-             'loadgrouplockboxcodes', 'loadlastpaymentdatabyclientbytacct', 'loadlatefeeexceptions', 'loadlockboxverificationdatabyclient', 'loadlockboxverificationdatabyclient_priorownerswithbalanceonly', 'loadnonstandardachsettings',
-             'loadopenbalancesbyclienttodate', 'loadopenchargesbyunitaccount', 'loadopendelinquencychargesbyclientandpc', 'loadopendelinquencychargesbyclientshort', 'loadopendelinquencychargesbyunitaccount', 'loadopendepositsformultiple',
-             'loadpaymentsforpositivepayoutput', 'loadpendingachbatches', 'loadpendingachpaymentbatches', 'loadpostinginfobyacctnumandlockboxcode', 'loadprimarypaymentpostingcodeforclient', 'loadrentalgrouprentpostingcodes',
-             'loadrentalgrouprentpostingcodesbyclient', 'loadunappliedpayments', 'loadunitaccountautoapplydebits', 'loadunitaccountautoapplydebitsbyclient', 'loadunitaccountautoapplydebitsbyunitaccount', 'loadunitaccountpayments',
-             'loadunitaccountpaymentsbyclient', 'loadunitaccountpaymentsbyclientbyartid', 'migratedeposititem', 'payments_ach_batches', 'payments_delinquency_rows', 'payments_deposit_rows',
-             'payments_lockbox_codes', 'payments_open_charges', 'payments_open_debits', 'payments_open_deposits', 'payments_open_items', 'payments_open_payments',
-             'payments_owner_name', 'payments_unitaccount_by_number', 'payments_validation_rows', 'reloaddelinquency', 'reloaddelinquencysummary', 'reopendeposititem',
+             'loadgrouplockboxcodes', 'loadinterestprocess', 'loadinterestprocesses', 'loadlastpaymentdatabyclientbytacct', 'loadlatefeeexceptions', 'loadlinkedruninterestprocesses',
+             'loadlockboxverificationdatabyclient', 'loadlockboxverificationdatabyclient_priorownerswithbalanceonly', 'loadmanualreasons', 'loadnonstandardachsettings', 'loadopenbalancesbyclienttodate', 'loadopenchargesbyclientwithappliedinteresttodate',
+             'loadopenchargesbyunitaccount', 'loadopendelinquencychargesbyclientandpc', 'loadopendelinquencychargesbyclientshort', 'loadopendelinquencychargesbyunitaccount', 'loadopendepositsformultiple', 'loadpaymentsforpositivepayoutput',
+             'loadpendingachbatches', 'loadpendingachpaymentbatches', 'loadpostinginfobyacctnumandlockboxcode', 'loadprimarypaymentpostingcodeforclient', 'loadrentalgrouprentpostingcodes', 'loadrentalgrouprentpostingcodesbyclient',
+             'loadunappliedpayments', 'loadunitaccountautoapplydebits', 'loadunitaccountautoapplydebitsbyclient', 'loadunitaccountautoapplydebitsbyunitaccount', 'loadunitaccountpayments', 'loadunitaccountpaymentsbyclient',
+             'loadunitaccountpaymentsbyclientbyartid', 'migratedeposititem', 'payments_ach_batches', 'payments_delinquency_rows', 'payments_deposit_rows', 'payments_lockbox_codes',
+             'payments_open_charges', 'payments_open_debits', 'payments_open_deposits', 'payments_open_items', 'payments_open_payments', 'payments_owner_name',
+             'payments_unitaccount_by_number', 'payments_validation_rows', 'postappliedinterestentry', 'reloaddelinquency', 'reloaddelinquencysummary', 'reopendeposititem',
              'report_securitydeposits', 'reports_depositlisting', 'saveclientcollectionpolicy', 'savedefaultimportdefinition', 'savedelinquency', 'savedelinquencyprintbatch',
-             'savedelinquencyprintbatchitem', 'savemanualprocessreason', 'savepospayitem', 'sched_quavenopositivepay', 'setdelinquencywebaccessbyunitaccount', 'setquavenopospay',
-             'superadvancedelinquency', 'unitaccountachcount', 'updatestagedisplayorder']) LOOP
+             'savedelinquencyprintbatchitem', 'saveinterestprocess', 'saveinterestrunprocess', 'savelatefeeprocess', 'savemanualprocessreason', 'savepospayitem',
+             'sched_quavenopositivepay', 'setdelinquencywebaccessbyunitaccount', 'setquavenopospay', 'superadvancedelinquency', 'unitaccountachcount', 'updatestagedisplayorder']) LOOP
     EXECUTE 'DROP FUNCTION ' || f || ' CASCADE';
   END LOOP;
 END $$;
@@ -1360,4 +1362,166 @@ RETURNS TABLE (ProcessCount integer) LANGUAGE sql AS $$
   SELECT CASE WHEN p_type = 1
               THEN (SELECT count(*) FROM DelinquencyProcesses p WHERE NOT p.IsDeleted AND (COALESCE(p_name, '') = '' OR p.ProcessName = p_name))
               ELSE (SELECT count(*) FROM NotificationProcesses n WHERE NOT COALESCE(n.IsDeleted, false) AND (COALESCE(p_name, '') = '' OR n.ProcessName = p_name)) END::integer;
+$$;
+
+-- ===================================================================== interest and late fees
+
+-- 002 InterestProcess: one interest process; a client's processes (frmInterest, DelinquencyProcessing).
+CREATE OR REPLACE FUNCTION LoadInterestProcess(p_processid integer)
+RETURNS SETOF InterestProcesses LANGUAGE sql AS $$
+  SELECT * FROM InterestProcesses WHERE ProcessID = p_processid;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadInterestProcesses(p_clientid integer)
+RETURNS SETOF InterestProcesses LANGUAGE sql AS $$
+  SELECT * FROM InterestProcesses WHERE ClientID = p_clientid AND NOT IsDeleted ORDER BY ProcessName, ProcessID;
+$$;
+
+-- 002 InterestProcess.Save: inserts (ProcessID 0) or updates; output NewID.
+CREATE OR REPLACE FUNCTION SaveInterestProcess(p_processid integer, p_clientid integer, p_processname text, p_processdescription text, p_postingcodeid integer,
+  p_latedaycount integer, p_lagdaycount integer, p_percentage numeric, p_interval integer, p_minimumbalance numeric, p_costcenteroption integer,
+  p_costcenterid integer, p_isdeleted boolean, p_targetrunday integer, p_userid integer)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE id integer := p_processid;
+BEGIN
+  IF COALESCE(id, 0) = 0 THEN
+    INSERT INTO InterestProcesses (ClientID, ProcessName, ProcessDescription, PostingCodeID, LateDayCount, LagDayCount, Percentage, Interval, MinimumBalance,
+                                   CostCenterOption, CostCenterID, IsDeleted, TargetRunDay, CreatedBy)
+    VALUES (p_clientid, p_processname, p_processdescription, p_postingcodeid, COALESCE(p_latedaycount, 0), COALESCE(p_lagdaycount, 0), COALESCE(p_percentage, 0),
+            COALESCE(p_interval, 0), COALESCE(p_minimumbalance, 0), COALESCE(p_costcenteroption, 0), NULLIF(p_costcenterid, 0), COALESCE(p_isdeleted, false),
+            COALESCE(p_targetrunday, 0), p_userid)
+    RETURNING ProcessID INTO id;
+  ELSE
+    UPDATE InterestProcesses SET ClientID = p_clientid, ProcessName = p_processname, ProcessDescription = p_processdescription, PostingCodeID = p_postingcodeid,
+           LateDayCount = COALESCE(p_latedaycount, 0), LagDayCount = COALESCE(p_lagdaycount, 0), Percentage = COALESCE(p_percentage, 0), Interval = COALESCE(p_interval, 0),
+           MinimumBalance = COALESCE(p_minimumbalance, 0), CostCenterOption = COALESCE(p_costcenteroption, 0), CostCenterID = NULLIF(p_costcenterid, 0),
+           IsDeleted = COALESCE(p_isdeleted, false), TargetRunDay = COALESCE(p_targetrunday, 0), LastModified = LOCALTIMESTAMP
+    WHERE ProcessID = id;
+  END IF;
+  RETURN QUERY SELECT id;
+END $$;
+
+-- The charge posting codes an interest or late-fee process charges on.
+CREATE OR REPLACE FUNCTION GetLinkedPostingCodesByIP(p_processid integer)
+RETURNS TABLE (PostingCodeID integer) LANGUAGE sql AS $$
+  SELECT l.PostingCodeID FROM InterestProcess_PostingCodes l WHERE l.InterestProcessID = p_processid ORDER BY l.PostingCodeID;
+$$;
+
+CREATE OR REPLACE FUNCTION GetLinkedPostingCodesByLFP(p_processid integer)
+RETURNS TABLE (PostingCodeID integer) LANGUAGE sql AS $$
+  SELECT l.PostingCodeID FROM LateFeeProcess_PostingCodes l WHERE l.LateFeeProcessID = p_processid ORDER BY l.PostingCodeID;
+$$;
+
+-- 002 InterestProcess: the run processes an interest process belongs to.
+CREATE OR REPLACE FUNCTION LoadLinkedRunInterestProcesses(p_processid integer)
+RETURNS TABLE (RunProcessID integer) LANGUAGE sql AS $$
+  SELECT l.RunProcessID FROM LinkInterestProcessToInterestRunProcess l JOIN InterestRunProcesses r ON r.RunProcessID = l.RunProcessID AND NOT r.IsDeleted
+  WHERE l.ProcessID = p_processid ORDER BY l.RunProcessID;
+$$;
+
+-- frmConfigureRunInterestProcesses: a run process saved (0 inserts) and deleted.
+CREATE OR REPLACE FUNCTION SaveInterestRunProcess(p_runprocessid integer, p_processname varchar, p_description varchar, p_lastrun timestamp, p_userid integer)
+RETURNS TABLE (RunProcessID integer) LANGUAGE plpgsql AS $$
+DECLARE id integer := p_runprocessid;
+BEGIN
+  IF COALESCE(id, 0) = 0 THEN
+    INSERT INTO InterestRunProcesses (ProcessName, Description, LastRun, CreatedBy) VALUES (p_processname, p_description, p_lastrun, p_userid)
+    RETURNING InterestRunProcesses.RunProcessID INTO id;
+  ELSE
+    UPDATE InterestRunProcesses SET ProcessName = p_processname, Description = p_description, LastRun = p_lastrun, LastModified = LOCALTIMESTAMP
+    WHERE InterestRunProcesses.RunProcessID = id;
+  END IF;
+  RETURN QUERY SELECT id;
+END $$;
+
+CREATE OR REPLACE FUNCTION DeleteInterestRunProcess(p_runprocessid integer, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  DELETE FROM LinkInterestProcessToInterestRunProcess WHERE RunProcessID = p_runprocessid;
+  UPDATE InterestRunProcesses SET IsDeleted = true, LastModified = LOCALTIMESTAMP WHERE RunProcessID = p_runprocessid;
+$$;
+
+-- DelinquencyProcessing.RunInterestProcess: a client's charges posted in a period with what was
+-- applied to them (TotalAP), when interest was last charged on them, and the home and owner.
+CREATE OR REPLACE FUNCTION LoadOpenChargesByClientWithAppliedInterestToDate(p_clientid integer, p_from timestamp, p_to timestamp)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, ClientName varchar, UnitAccountID integer, AccountNumber varchar, IsCurrent boolean, TAcctID integer, TAcctName varchar,
+               PostingCodeID integer, CostCenterID integer, PostingDate timestamp, Description varchar, Amount numeric(19,4), TotalAP numeric(19,4),
+               LastInterestPostDate timestamp, FirstName1 varchar, LastName1 varchar, DisplayName varchar, Address1 varchar, LotNumber integer, UnitNumber varchar,
+               GroupName varchar, DelinquencyStatus varchar)
+LANGUAGE sql AS $$
+  SELECT t.ARTransactionID, t.ClientID, c.ClientName, t.UnitAccountID, ua.AccountNumber, COALESCE(ua.IsCurrent, true), t.TAcctID, ta.TAcctName,
+         t.PostingCodeID, t.CCID, t.PostingDate, t.Description, t.Amount,
+         COALESCE((SELECT sum(a.Amount) FROM AppliedPayments a WHERE a.ARTransChargeID = t.ARTransactionID AND NOT COALESCE(a.IsDeleted, false)), 0),
+         (SELECT max(i.ProcessingDate) FROM AppliedInterest i WHERE i.ARTransactionID = t.ARTransactionID),
+         ct.FirstName, ct.LastName, payments_owner_name(t.UnitAccountID), u.Address1, u.LotNumber, u.UnitNumber, g.GroupName,
+         (SELECT s.StageName FROM Delinquencies d JOIN DelinquencyStages s ON s.StageID = d.StageID
+          WHERE d.UnitAccountID = t.UnitAccountID AND COALESCE(d.Closed, 0) = 0 AND NOT COALESCE(d.IsDeleted, false) ORDER BY s.DisplayOrder DESC LIMIT 1)
+  FROM ARTransactions t JOIN Clients c ON c.ClientID = t.ClientID
+  JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID LEFT JOIN Units u ON u.UnitID = ua.UnitID LEFT JOIN Groups g ON g.GroupID = ua.GroupID
+  LEFT JOIN TransactionAccounts ta ON ta.TAcctID = t.TAcctID
+  LEFT JOIN LATERAL (SELECT x.* FROM LinkContactToUnitAccount l JOIN Contacts x ON x.ContactID = l.ContactID WHERE l.UnitAccountID = t.UnitAccountID ORDER BY x.ContactID LIMIT 1) ct ON true
+  WHERE t.ClientID = p_clientid AND t.Amount > 0 AND NOT COALESCE(t.Reversed, false) AND COALESCE(t.ReversalID, 0) = 0 AND NOT COALESCE(t.IsDeleted, false)
+    AND t.PostingDate BETWEEN COALESCE(p_from, '-infinity') AND COALESCE(p_to, 'infinity')
+  ORDER BY ua.AccountNumber, t.PostingDate, t.ARTransactionID;
+$$;
+
+-- DelinquencyProcessing.RunInterestProcess: the applications to a client's charges with the date of the payment.
+CREATE OR REPLACE FUNCTION LoadAppliedPaymentsForOpenCharges(p_clientid integer)
+RETURNS TABLE (ARTransactionID integer, PaymentARTransactionID integer, Amount numeric(19,4), PaymentDate timestamp)
+LANGUAGE sql AS $$
+  SELECT a.ARTransChargeID, a.ARTransPaymentID, a.Amount, COALESCE(p.PostingDate, a.PostingDate)
+  FROM AppliedPayments a JOIN ARTransactions t ON t.ARTransactionID = a.ARTransChargeID LEFT JOIN ARTransactions p ON p.ARTransactionID = a.ARTransPaymentID
+  WHERE t.ClientID = p_clientid AND NOT COALESCE(a.IsDeleted, false)
+  ORDER BY a.ARTransChargeID, 4;
+$$;
+
+-- DelinquencyProcessing (interest posted): interest charged on a charge up to the processing date.
+CREATE OR REPLACE FUNCTION PostAppliedInterestEntry(p_artransactionid integer, p_interestartransactionid integer, p_processingdate timestamp, p_unitaccountid integer,
+  p_clientid integer, p_amount numeric, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  INSERT INTO AppliedInterest (ARTransactionID, InterestARTransactionID, ProcessingDate, UnitAccountID, ClientID, Amount, CreatedBy)
+  VALUES (p_artransactionid, p_interestartransactionid, p_processingdate, p_unitaccountid, p_clientid, p_amount, p_userid);
+  UPDATE ARTransactions SET InterestApplied = true WHERE ARTransactionID = p_artransactionid;
+  UPDATE ARTransactions SET IsInterest = true WHERE ARTransactionID = p_interestartransactionid;
+$$;
+
+-- 002 LateFeeProcess.Save: inserts (ProcessID 0) or updates; output NewID.
+CREATE OR REPLACE FUNCTION SaveLateFeeProcess(p_processid integer, p_clientid integer, p_processname varchar, p_processdescription varchar, p_postingcodeid integer,
+  p_latedaycount integer, p_lagdaycount integer, p_latefee numeric, p_percentage numeric, p_feetype integer, p_minimumbalance numeric, p_oncepermonth boolean,
+  p_isdeleted boolean, p_userid integer)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE id integer := p_processid;
+BEGIN
+  IF COALESCE(id, 0) = 0 THEN
+    INSERT INTO LateFeeProcesses (ClientID, ProcessName, ProcessDescription, PostingCodeID, LateDayCount, LagDayCount, LateFee, Percentage, FeeType, MinimumBalance,
+                                  OncePerMonth, IsDeleted, CreatedBy)
+    VALUES (p_clientid, p_processname, p_processdescription, p_postingcodeid, COALESCE(p_latedaycount, 0), COALESCE(p_lagdaycount, 0), COALESCE(p_latefee, 0),
+            COALESCE(p_percentage, 0), COALESCE(p_feetype, 0), COALESCE(p_minimumbalance, 0), COALESCE(p_oncepermonth, false), COALESCE(p_isdeleted, false), p_userid)
+    RETURNING ProcessID INTO id;
+  ELSE
+    UPDATE LateFeeProcesses SET ClientID = p_clientid, ProcessName = p_processname, ProcessDescription = p_processdescription, PostingCodeID = p_postingcodeid,
+           LateDayCount = COALESCE(p_latedaycount, 0), LagDayCount = COALESCE(p_lagdaycount, 0), LateFee = COALESCE(p_latefee, 0), Percentage = COALESCE(p_percentage, 0),
+           FeeType = COALESCE(p_feetype, 0), MinimumBalance = COALESCE(p_minimumbalance, 0), OncePerMonth = COALESCE(p_oncepermonth, false),
+           IsDeleted = COALESCE(p_isdeleted, false), LastModified = LOCALTIMESTAMP
+    WHERE ProcessID = id;
+  END IF;
+  RETURN QUERY SELECT id;
+END $$;
+
+-- Batches: a new batch number of a batch type (deposit entry, delinquency, rental owner transfers...).
+CREATE OR REPLACE FUNCTION GetNextBatchID(p_batchtypeid integer, p_description text, p_batchdate timestamp, p_supportingtext text, p_userid integer)
+RETURNS TABLE (BatchID integer) LANGUAGE sql AS $$
+  INSERT INTO Batches (BatchTypeID, Description, BatchDate, SupportingText, CreatedBy) VALUES (p_batchtypeid, p_description, p_batchdate, p_supportingtext, p_userid)
+  RETURNING BatchID;
+$$;
+
+-- frmDelinquency / frmManualProcessReason: the reasons a delinquency may be processed by hand only.
+CREATE OR REPLACE FUNCTION LoadManualReasons()
+RETURNS TABLE (ManualReasonID integer, ManualProcessReason varchar) LANGUAGE sql AS $$
+  SELECT r.ID, r.ReasonText FROM ManualProcessReasons r WHERE NOT r.IsDeleted ORDER BY r.ReasonText;
+$$;
+
+-- DelinquencyProcessing: every client's overrides of delinquency processes (excluded, balances, days).
+CREATE OR REPLACE FUNCTION LoadClientProcessOverrides()
+RETURNS SETOF DelinquencyOverrides LANGUAGE sql AS $$
+  SELECT * FROM DelinquencyOverrides WHERE StageID IS NULL AND NOT COALESCE(IsDeleted, false) ORDER BY ClientID, ProcessID;
 $$;

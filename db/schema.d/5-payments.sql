@@ -368,15 +368,63 @@ CREATE TABLE IF NOT EXISTS DelinquencyPrintBatchItems (
 
 -- Late-fee processes (002 LateFeeProcess; SaveLateFeeProcess).
 CREATE TABLE IF NOT EXISTS LateFeeProcesses (
-  LateFeeProcessID serial PRIMARY KEY,
+  ProcessID serial PRIMARY KEY,
   ClientID integer,
   ProcessName varchar(100),
-  Amount numeric(19,4),
-  Percentage numeric(19,4),
-  MinimumBalance numeric(19,4),
-  DaysLate integer,
+  ProcessDescription varchar(255),
   PostingCodeID integer,
+  LateDayCount integer NOT NULL DEFAULT 0,
+  LagDayCount integer NOT NULL DEFAULT 0,
+  LateFee numeric(19,4) NOT NULL DEFAULT 0,
+  Percentage numeric(19,4) NOT NULL DEFAULT 0,
+  FeeType integer NOT NULL DEFAULT 0,
+  MinimumBalance numeric(19,4) NOT NULL DEFAULT 0,
+  OncePerMonth boolean NOT NULL DEFAULT false,
   CreatedBy integer,
   LastModified timestamp,
   IsDeleted boolean NOT NULL DEFAULT false
+);
+
+-- Interest processes of a client (002 InterestProcess) and the run processes that group them
+-- (frmConfigureRunInterestProcesses).
+CREATE TABLE IF NOT EXISTS InterestProcesses (
+  ProcessID serial PRIMARY KEY,
+  ClientID integer,
+  ProcessName varchar(100),
+  ProcessDescription varchar(255),
+  PostingCodeID integer,
+  LateDayCount integer NOT NULL DEFAULT 0,
+  LagDayCount integer NOT NULL DEFAULT 0,
+  Percentage numeric(19,4) NOT NULL DEFAULT 0,
+  Interval integer NOT NULL DEFAULT 0,
+  MinimumBalance numeric(19,4) NOT NULL DEFAULT 0,
+  CostCenterOption integer NOT NULL DEFAULT 0,
+  CostCenterID integer,
+  TargetRunDay integer NOT NULL DEFAULT 0,
+  CreatedBy integer,
+  LastModified timestamp,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+CREATE TABLE IF NOT EXISTS InterestRunProcesses (
+  RunProcessID serial PRIMARY KEY,
+  ProcessName varchar(100),
+  Description varchar(255),
+  LastRun timestamp,
+  CreatedBy integer,
+  LastModified timestamp,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+-- Interest charged on a charge up to a date (PostAppliedInterestEntry); the next run starts there.
+CREATE TABLE IF NOT EXISTS AppliedInterest (
+  ID serial PRIMARY KEY,
+  ARTransactionID integer,
+  InterestARTransactionID integer,
+  ProcessingDate timestamp,
+  UnitAccountID integer,
+  ClientID integer,
+  Amount numeric(19,4),
+  CreatedBy integer,
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP
 );

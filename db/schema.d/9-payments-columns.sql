@@ -258,3 +258,11 @@ ALTER TABLE Vendors ADD COLUMN IF NOT EXISTS VendorName varchar(100);
 CREATE TABLE IF NOT EXISTS NotificationProcesses (ProcessID serial PRIMARY KEY);
 ALTER TABLE NotificationProcesses ADD COLUMN IF NOT EXISTS ProcessName varchar(100);
 ALTER TABLE NotificationProcesses ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT false;
+ALTER TABLE ARTransactions ADD COLUMN IF NOT EXISTS InterestApplied boolean DEFAULT false;
+
+CREATE TABLE IF NOT EXISTS Batches (BatchID serial PRIMARY KEY);
+ALTER TABLE Batches ADD COLUMN IF NOT EXISTS BatchTypeID integer;
+ALTER TABLE Batches ADD COLUMN IF NOT EXISTS Description text;
+ALTER TABLE Batches ADD COLUMN IF NOT EXISTS BatchDate timestamp;
+ALTER TABLE Batches ADD COLUMN IF NOT EXISTS SupportingText text;
+ALTER TABLE Batches ADD COLUMN IF NOT EXISTS CreatedBy integer;
