@@ -913,3 +913,214 @@ RETURNS TABLE (ClientID integer, ARBasis integer, APBasis integer, APGLAccountID
 LANGUAGE sql STABLE AS $$
   SELECT c.ClientID, c.ARBasis, c.APBasis, c.APGLAccountID, c.RetainedEarningsGLAccountID, c.FYStartMonth FROM Clients c WHERE c.ClientID = $1
 $$;
+
+-- ===== Change of owner wizard (frmChangeOwnerWizard) and its ledger steps =====
+
+-- An account's transactions in one transaction account as ARTransaction reads them, with their
+-- posting code and how much of each has been applied.
+CREATE OR REPLACE VIEW ua_transaction_rows AS
+  SELECT t.ARTransactionID, t.PostingDate, t.PostingCodeID, t.Amount, t.Description, t.UnitAccountID, t.TAcctID, t.ClientID, t.GLTransactionID,
+         t.PaymentType, t.RefNumber, t.Source, t.BatchID, t.SplitLinkID, t.Reversed, t.ReversalID, t.ChangedID, t.ShowReversal, t.Refund,
+         t.RefundInvoiceID, t.ARBasis, t.ACH, t.ACHDefID, t.InterestApplied, t.IsInterest, t.SupportingText, t.CCID AS CostCenterID, t.CCID,
+         t.InDispute, t.DelinquencyID, t.PartiallyReversed, t.PartialReversalID, t.LockboxRecordID, t.DateCreated, t.IsDeleted,
+         pc.PostingCode, pc.Type AS PostingCodeType,
+         COALESCE((SELECT sum(ap.Amount) FROM AppliedPayments ap WHERE (ap.ARTransChargeID = t.ARTransactionID OR ap.ARTransPaymentID = t.ARTransactionID)
+                   AND NOT COALESCE(ap.IsDeleted, false) AND NOT ap.Reversed), 0)::numeric(19,4) AS AppliedAmount
+  FROM ARTransactions t LEFT JOIN PostingCodes pc ON pc.PostingCodeID = t.PostingCodeID;
+
+-- All of them (history), or those still open (not reversed, not fully applied).
+CREATE OR REPLACE FUNCTION LoadUnitTransactionAccountDetailsCOO(UnitAccountID integer, TAcctID integer)
+RETURNS SETOF ua_transaction_rows LANGUAGE sql STABLE AS $$
+  SELECT * FROM ua_transaction_rows r WHERE r.UnitAccountID = $1 AND r.TAcctID = $2 AND NOT r.IsDeleted ORDER BY r.PostingDate, r.ARTransactionID
+$$;
+CREATE OR REPLACE FUNCTION LoadUnitTransactionAccountDetailsCOOOpen(UnitAccountID integer, TAcctID integer)
+RETURNS SETOF ua_transaction_rows LANGUAGE sql STABLE AS $$
+  SELECT * FROM ua_transaction_rows r WHERE r.UnitAccountID = $1 AND r.TAcctID = $2 AND NOT r.IsDeleted AND NOT r.Reversed AND r.ReversalID = 0
+    AND abs(r.Amount) > abs(r.AppliedAmount) ORDER BY r.PostingDate, r.ARTransactionID
+$$;
+
+-- The refunds of an account (a refund charge applied to the payment it gives back).
+CREATE OR REPLACE FUNCTION GetRefundTransactionIDS(UnitAccountID integer)
+RETURNS TABLE (RefundTransactionID integer, RefundedTransactionID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT r.ARTransactionID, ap.ARTransPaymentID FROM ARTransactions r
+  JOIN AppliedPayments ap ON ap.ARTransChargeID = r.ARTransactionID AND NOT COALESCE(ap.IsDeleted, false) AND NOT ap.Reversed
+  WHERE r.UnitAccountID = $1 AND r.Refund AND NOT r.IsDeleted
+$$;
+-- The payments of an account that are applied to a refund (they may not be reversed or moved).
+CREATE OR REPLACE FUNCTION GetARTransactionPaymentIDSOnRefund(UnitAccountID integer)
+RETURNS TABLE (ARTransactionID integer, RefundTransactionID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT g.RefundedTransactionID, g.RefundTransactionID FROM GetRefundTransactionIDS($1) g
+$$;
+
+-- The applications of a payment to charges.
+CREATE OR REPLACE FUNCTION LoadAppliedPaymentsByPaymentTransaction(ARTransactionID integer)
+RETURNS TABLE (ID integer, ARTransChargeID integer, ARTransPaymentID integer, Amount numeric, GLTransactionID integer, PostingDate timestamp,
+               LastReversalDate timestamp, OrigPostingDate timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT ap.ID, ap.ARTransChargeID, ap.ARTransPaymentID, ap.Amount, ap.GLTransactionID, ap.PostingDate, ap.ReversalDate, p.PostingDate
+  FROM AppliedPayments ap LEFT JOIN ARTransactions p ON p.ARTransactionID = ap.ARTransPaymentID
+  WHERE ap.ARTransPaymentID = $1 AND NOT COALESCE(ap.IsDeleted, false) AND NOT ap.Reversed ORDER BY ap.PostingDate, ap.ID
+$$;
+
+-- FrmApplicationTimeline: every application to or of a transaction, reversed ones with their date.
+CREATE OR REPLACE FUNCTION GetAppliedPaymentsTimeline(ARTransactionID integer)
+RETURNS TABLE (ID integer, ARTransChargeID integer, ARTransPaymentID integer, ApplicationDate timestamp, Amount numeric, Reversed boolean, ReversalDate timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT ap.ID, ap.ARTransChargeID, ap.ARTransPaymentID, ap.PostingDate, ap.Amount, ap.Reversed, ap.ReversalDate FROM AppliedPayments ap
+  WHERE (ap.ARTransChargeID = $1 OR ap.ARTransPaymentID = $1) AND NOT COALESCE(ap.IsDeleted, false) ORDER BY ap.PostingDate, ap.ID
+$$;
+
+-- A transaction's applications reversed as of a date (it moves to the new owner).
+CREATE OR REPLACE FUNCTION ClearAppliedPaymentsByARTransactionID(ARTransactionID integer, ReversalDate timestamp, UserID integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE AppliedPayments SET Reversed = true, ReversalDate = COALESCE($2, LOCALTIMESTAMP), LastModified = LOCALTIMESTAMP, ModifiedBy = $3
+  WHERE (ARTransChargeID = $1 OR ARTransPaymentID = $1) AND NOT Reversed AND NOT COALESCE(IsDeleted, false)
+$$;
+
+-- The interest charged on an account's transactions.
+CREATE OR REPLACE FUNCTION GetAppliedInterestsByUnitAccountID(UnitAccountID integer)
+RETURNS TABLE (ID integer, ARTransactionID integer, InterestARTransactionID integer, Amount numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT a.ID, a.ARTransactionID, a.InterestARTransactionID, a.Amount FROM AppliedInterest a WHERE a.UnitAccountID = $1 AND NOT a.IsDeleted ORDER BY a.ID
+$$;
+-- An interest record moved with its transactions to the new owner's account.
+CREATE OR REPLACE FUNCTION TransferAppliedInterest(OrigTransactionID integer, NewTransactionID integer, OrigInterestTransactionID integer, NewInterestTransactionID integer, NewUnitAccountID integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE AppliedInterest SET ARTransactionID = $2, InterestARTransactionID = $4, UnitAccountID = $5
+  WHERE ARTransactionID = $1 AND InterestARTransactionID = $3 AND NOT IsDeleted
+$$;
+
+-- The open deposit of an association's bank account (the user's own where several may be
+-- open), a new one when there is none; its ID comes back.
+CREATE OR REPLACE FUNCTION GetOpenDepositID(ClientID integer, AccountID integer, UserID integer, AllowMultiple integer)
+RETURNS TABLE (DepositID integer) LANGUAGE plpgsql AS $$
+DECLARE id integer;
+BEGIN
+  SELECT d.DepositID INTO id FROM Deposits d
+  WHERE d.ClientID = $1 AND d.AccountID = $2 AND NOT d.IsClosed AND NOT d.IsDeleted AND (COALESCE($4, 0) = 0 OR d.CreatedBy = $3)
+  ORDER BY d.DepositID DESC LIMIT 1;
+  IF id IS NULL THEN
+    INSERT INTO Deposits (ClientID, AccountID, DepositDate, CreatedBy) VALUES ($1, $2, LOCALTIMESTAMP::date, $3) RETURNING Deposits.DepositID INTO id;
+  END IF;
+  RETURN QUERY SELECT id;
+END $$;
+
+-- A closed violation's notes and pictures copied to the violation that replaces it.
+CREATE OR REPLACE FUNCTION CopyNotesPicsAndRecs(Mode integer, OldViolationID integer, NewViolationID integer)
+RETURNS void LANGUAGE sql AS $$
+  INSERT INTO Notes (RefID, RefType, Note, NoteDate) SELECT $3, n.RefType, n.Note, n.NoteDate FROM Notes n WHERE n.RefType = 5 AND n.RefID = $2 AND NOT n.IsDeleted;
+  INSERT INTO PicRecs (RefID, RefType, Description, PicRecBLOB) SELECT $3, p.RefType, p.Description, p.PicRecBLOB FROM PicRecs p WHERE p.RefType = 5 AND p.RefID = $2 AND NOT p.IsDeleted;
+$$;
+
+-- A home sale alert done with: tied to the new owner's account.
+CREATE OR REPLACE FUNCTION CleanUpREDSAlertData(SourceID integer, UnitAccountID integer)
+RETURNS void LANGUAGE sql AS $$ UPDATE REDSAlertData SET UnitAccountID = $2, Processed = true WHERE SourceID = $1 $$;
+
+-- A transaction's description changed.
+CREATE OR REPLACE FUNCTION UpdateARTransactionText(ARTransactionID integer, Description text, UserID integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE ARTransactions SET Description = $2, LastModified = LOCALTIMESTAMP, ModifiedBy = $3 WHERE ARTransactions.ARTransactionID = $1
+$$;
+
+-- The home's violations with their item.
+CREATE OR REPLACE FUNCTION LoadViolationsCOW(UnitID integer)
+RETURNS TABLE (ViolationID integer, ViolationNumber varchar, ClientID integer, UnitID integer, UnitAccountID integer, KBItemID integer, ItemName varchar,
+               ViolationDate timestamp, ViolationType integer, Status integer)
+LANGUAGE sql STABLE AS $$
+  SELECT v.ViolationID, v.ViolationNumber, v.ClientID, v.UnitID, v.UnitAccountID, v.KBItemID, i.ItemName::varchar, v.ViolationDate, v.ViolationType, v.Status
+  FROM Violations v LEFT JOIN KBItems i ON i.KBItemID = v.KBItemID
+  WHERE NOT v.IsDeleted AND (v.UnitID = $1 OR v.UnitAccountID IN (SELECT ua.UnitAccountID FROM UnitAccounts ua WHERE ua.UnitID = $1))
+  ORDER BY v.ViolationDate, v.ViolationID
+$$;
+
+-- The home's maintenance problems (RefType 3 a home) with their item, status and notes; the
+-- wizard sends the viewer's filter values, of which the record alone matters here.
+CREATE OR REPLACE FUNCTION LoadProblemsCOW(RefType integer, RefID integer, p3 integer, p4 integer, p5 integer, p6 integer, p7 integer, p8 integer,
+  p9 integer, p10 integer, p11 integer, p12 integer, p13 integer, p14 timestamp, p15 timestamp, p16 integer, p17 integer, p18 integer, p19 integer,
+  p20 integer, p21 integer, p22 integer, UserID integer)
+RETURNS TABLE (ProblemID integer, GroupID integer, ClientID integer, RefType integer, RefID integer, LocX integer, LocY integer, Latitude numeric,
+               Longitude numeric, KBCatID integer, KBItemID integer, ItemName varchar, ProblemDate timestamp, Status integer, ActualStatus integer,
+               ProblemStatusID integer, Source integer, Print boolean, VendorID integer, WorkOrderNumber varchar, Description text,
+               DeadlineDate timestamp, InspectorID integer, PrintTemplateID integer, AllNotes text)
+LANGUAGE sql STABLE AS $$
+  SELECT m.ProblemID, m.GroupID, m.ClientID, m.RefType, m.RefID, 0, 0, 0::numeric, 0::numeric, m.KBCatID, m.KBItemID, i.ItemName::varchar, m.ProblemDate,
+         m.Status, m.Status, m.ProblemStatusID, 0, false, 0, m.WorkOrderNumber, m.Description, NULL::timestamp, 0, 0,
+         (SELECT string_agg(n.Note, E'\n' ORDER BY n.NoteID) FROM Notes n WHERE n.RefType = 6 AND n.RefID = m.ProblemID AND NOT n.IsDeleted)
+  FROM MaintenanceProblems m LEFT JOIN KBItems i ON i.KBItemID = m.KBItemID
+  WHERE m.RefType = $1 AND m.RefID = $2 AND NOT m.IsDeleted ORDER BY m.ProblemDate, m.ProblemID
+$$;
+
+-- frmProblem / FrmManageMaintStatuses / the wizard: the maintenance statuses.
+CREATE OR REPLACE FUNCTION LoadProblemStatuses()
+RETURNS TABLE (StatusID integer, Status varchar, BaseType integer, SystemType integer)
+LANGUAGE sql STABLE AS $$ SELECT s.StatusID, s.Status, s.BaseType, s.SystemType FROM ProblemStatuses s WHERE NOT s.IsDeleted ORDER BY s.BaseType, s.Status $$;
+
+-- ===== NSF wizard and statements =====
+
+-- frmNFSWizard: the returned-check fee of the association (the company's where it has none).
+CREATE OR REPLACE FUNCTION GetNSFFeeForClient(ClientID integer)
+RETURNS TABLE (NSFFee numeric) LANGUAGE sql STABLE AS $$
+  SELECT COALESCE(NULLIF(c.NSFFee, 0), (SELECT m.NSFFee FROM MgmtCoSettings m LIMIT 1), 0) FROM Clients c WHERE c.ClientID = $1
+$$;
+
+-- The templates of a usage type.
+CREATE OR REPLACE FUNCTION LoadTemplates(UsageType integer)
+RETURNS TABLE (TemplateID integer, Name varchar, UsageType integer, ClientID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT t.TemplateID, t.Name, t.UsageType, t.ClientID FROM Templates t WHERE NOT t.IsDeleted AND (t.UsageType = $1 OR $1 IS NULL) ORDER BY t.Name
+$$;
+
+-- The bank of the association's statement (its first active bank account's bank).
+CREATE OR REPLACE FUNCTION LoadBankForClientStatement(ClientID integer)
+RETURNS SETOF Banks LANGUAGE sql STABLE AS $$
+  SELECT b.* FROM Banks b WHERE b.BankID = (SELECT a.BankID FROM Accounts a WHERE a.ClientID = $1 AND a.BankID > 0 AND NOT a.IsDeleted AND NOT a.Inactive
+                                            ORDER BY a.Reserve, a.AccountNumber LIMIT 1) AND NOT b.IsDeleted
+$$;
+
+-- The association's coupon and late-fee settings (its lockbox code: that of its lockbox
+-- payment posting code).
+CREATE OR REPLACE FUNCTION LoadClientCouponSettings(ClientID integer)
+RETURNS TABLE (ClientID integer, ClientCode varchar, LockboxCode varchar, StatementLateDays integer, StatementLateFee numeric,
+               StatementLateFeePercentage numeric, StatementLateFeeType integer, VPC varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientCode,
+         (SELECT p.LockboxCode FROM PostingCodes p WHERE p.ClientID = c.ClientID AND p.LockBoxFlag AND NOT p.IsDeleted ORDER BY p.PostingCodeID LIMIT 1),
+         c.StatementLateDays, c.StatementLateFee, c.StatementLateFeePercentage, c.StatementLateFeeType, c.ClientCode
+  FROM Clients c WHERE c.ClientID = $1
+$$;
+
+-- The contacts of an account a statement goes to, with their mail / email choices for
+-- statements and delinquency letters, and the address mail goes to (the home's where the
+-- contact's is the same as the unit).
+CREATE OR REPLACE FUNCTION GetStatementDetails(UnitAccountID integer)
+RETURNS TABLE (ContactID integer, DisplayName varchar, IsPrimary boolean, MailStatement boolean, Email boolean, DelMailStatement boolean, DelEmail boolean,
+               EmailAddress varchar, r_InCareOf varchar, r_UnitNumber varchar, r_Address1 varchar, r_Address2 varchar, r_City varchar, r_State varchar,
+               r_ZipCode varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ContactID, c.DisplayName, l.IsPrimary,
+         COALESCE(s.Mail, true), COALESCE(s.Email, false), COALESCE(d.Mail, true), COALESCE(d.Email, false), c.Email1, c.InCareOf,
+         CASE WHEN c.SameAsUnit THEN u.UnitNumber ELSE c.UnitNumber END, CASE WHEN c.SameAsUnit THEN u.Address1 ELSE c.Address1 END,
+         CASE WHEN c.SameAsUnit THEN u.Address2 ELSE c.Address2 END, CASE WHEN c.SameAsUnit THEN u.City ELSE c.City END,
+         CASE WHEN c.SameAsUnit THEN u.State ELSE c.State END, CASE WHEN c.SameAsUnit THEN u.ZipCode ELSE c.ZipCode END
+  FROM LinkContactToUnitAccount l JOIN Contacts c ON c.ContactID = l.ContactID AND NOT c.IsDeleted
+  JOIN UnitAccounts ua ON ua.UnitAccountID = l.UnitAccountID LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  LEFT JOIN LATERAL (SELECT m.Mail, m.Email FROM GetMailingMatrixItemForUser('Statements', 0, c.ContactID) m LIMIT 1) s ON true
+  LEFT JOIN LATERAL (SELECT m.Mail, m.Email FROM GetMailingMatrixItemForUser('Delinquency Letters', 0, c.ContactID) m LIMIT 1) d ON true
+  WHERE l.UnitAccountID = $1 AND NOT l.IsDeleted AND (l.IsOwner OR l.IsPrimary OR NOT l.IsOccupant)
+  ORDER BY l.IsPrimary DESC, c.ContactID
+$$;
+
+-- Statements / frmRunStatements / frmNFSWizard: a statement's record (its document already
+-- stored under its ID) tied to the association, account and period.
+CREATE OR REPLACE FUNCTION SaveStatement(StatementID integer, ClientID integer, UnitAccountID integer, RefID integer, RefType integer,
+  PreviousDate timestamp, StatementDate timestamp, UserID integer)
+RETURNS void LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE Statements s SET ClientID = $2, UnitAccountID = $3, RefID = $4, RefType = $5, PreviousDate = $6, StatementDate = $7, LastModified = LOCALTIMESTAMP, ModifiedBy = $8
+  WHERE s.StatementID = $1;
+  IF NOT FOUND THEN
+    INSERT INTO Statements (StatementID, ClientID, UnitAccountID, RefID, RefType, PreviousDate, StatementDate, CreatedBy) VALUES ($1, $2, $3, $4, $5, $6, $7, $8);
+  END IF;
+END $$;

@@ -274,3 +274,70 @@ ALTER TABLE Payments ADD COLUMN IF NOT EXISTS CheckNumberSeries integer NOT NULL
 ALTER TABLE Payments ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 CREATE TABLE IF NOT EXISTS BudgetItems (BudgetItemID serial PRIMARY KEY);
 ALTER TABLE BudgetItems ADD COLUMN IF NOT EXISTS AccountID integer NOT NULL DEFAULT 0;
+
+-- Maintenance problems (work orders) of a home; their statuses.
+CREATE TABLE IF NOT EXISTS MaintenanceProblems (ProblemID serial PRIMARY KEY);
+ALTER TABLE MaintenanceProblems ADD COLUMN IF NOT EXISTS ClientID integer NOT NULL DEFAULT 0;
+ALTER TABLE MaintenanceProblems ADD COLUMN IF NOT EXISTS GroupID integer NOT NULL DEFAULT 0;
+ALTER TABLE MaintenanceProblems ADD COLUMN IF NOT EXISTS RefType integer NOT NULL DEFAULT 0;
+ALTER TABLE MaintenanceProblems ADD COLUMN IF NOT EXISTS RefID integer NOT NULL DEFAULT 0;
+ALTER TABLE MaintenanceProblems ADD COLUMN IF NOT EXISTS KBCatID integer NOT NULL DEFAULT 0;
+ALTER TABLE MaintenanceProblems ADD COLUMN IF NOT EXISTS KBItemID integer NOT NULL DEFAULT 0;
+ALTER TABLE MaintenanceProblems ADD COLUMN IF NOT EXISTS ProblemDate timestamp;
+ALTER TABLE MaintenanceProblems ADD COLUMN IF NOT EXISTS Status integer NOT NULL DEFAULT 0;
+ALTER TABLE MaintenanceProblems ADD COLUMN IF NOT EXISTS ProblemStatusID integer NOT NULL DEFAULT 0;
+ALTER TABLE MaintenanceProblems ADD COLUMN IF NOT EXISTS WorkOrderNumber varchar(50);
+ALTER TABLE MaintenanceProblems ADD COLUMN IF NOT EXISTS Description text;
+ALTER TABLE MaintenanceProblems ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+CREATE TABLE IF NOT EXISTS ProblemStatuses (StatusID serial PRIMARY KEY);
+ALTER TABLE ProblemStatuses ADD COLUMN IF NOT EXISTS Status varchar(100);
+ALTER TABLE ProblemStatuses ADD COLUMN IF NOT EXISTS BaseType integer NOT NULL DEFAULT 0;
+ALTER TABLE ProblemStatuses ADD COLUMN IF NOT EXISTS SystemType integer NOT NULL DEFAULT 0;
+ALTER TABLE ProblemStatuses ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+ALTER TABLE Violations ADD COLUMN IF NOT EXISTS ViolationNumber varchar(50);
+ALTER TABLE Violations ADD COLUMN IF NOT EXISTS KBItemID integer NOT NULL DEFAULT 0;
+ALTER TABLE Violations ADD COLUMN IF NOT EXISTS ViolationType integer NOT NULL DEFAULT 0;
+ALTER TABLE Violations ADD COLUMN IF NOT EXISTS Status integer NOT NULL DEFAULT 0;
+ALTER TABLE Notes ADD COLUMN IF NOT EXISTS Note text;
+ALTER TABLE Notes ADD COLUMN IF NOT EXISTS NoteDate timestamp;
+-- Pictures and records kept with a violation.
+CREATE TABLE IF NOT EXISTS PicRecs (PicRecID serial PRIMARY KEY);
+ALTER TABLE PicRecs ADD COLUMN IF NOT EXISTS RefID integer NOT NULL DEFAULT 0;
+ALTER TABLE PicRecs ADD COLUMN IF NOT EXISTS RefType integer NOT NULL DEFAULT 0;
+ALTER TABLE PicRecs ADD COLUMN IF NOT EXISTS Description text;
+ALTER TABLE PicRecs ADD COLUMN IF NOT EXISTS PicRecBLOB bytea;
+ALTER TABLE PicRecs ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+-- Interest charged on an AR transaction (the interest transaction, the charge it was on).
+CREATE TABLE IF NOT EXISTS AppliedInterest (ID serial PRIMARY KEY);
+ALTER TABLE AppliedInterest ADD COLUMN IF NOT EXISTS UnitAccountID integer NOT NULL DEFAULT 0;
+ALTER TABLE AppliedInterest ADD COLUMN IF NOT EXISTS ARTransactionID integer NOT NULL DEFAULT 0;
+ALTER TABLE AppliedInterest ADD COLUMN IF NOT EXISTS InterestARTransactionID integer NOT NULL DEFAULT 0;
+ALTER TABLE AppliedInterest ADD COLUMN IF NOT EXISTS Amount numeric(19,4) NOT NULL DEFAULT 0;
+ALTER TABLE AppliedInterest ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+-- Open deposits of an association's bank account; alerts of a home sale (REDS) waiting on an account.
+CREATE TABLE IF NOT EXISTS Deposits (DepositID serial PRIMARY KEY);
+ALTER TABLE Deposits ADD COLUMN IF NOT EXISTS ClientID integer NOT NULL DEFAULT 0;
+ALTER TABLE Deposits ADD COLUMN IF NOT EXISTS AccountID integer NOT NULL DEFAULT 0;
+ALTER TABLE Deposits ADD COLUMN IF NOT EXISTS DepositDate timestamp;
+ALTER TABLE Deposits ADD COLUMN IF NOT EXISTS IsClosed boolean NOT NULL DEFAULT false;
+ALTER TABLE Deposits ADD COLUMN IF NOT EXISTS CreatedBy integer;
+ALTER TABLE Deposits ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+CREATE TABLE IF NOT EXISTS REDSAlertData (ID serial PRIMARY KEY);
+ALTER TABLE REDSAlertData ADD COLUMN IF NOT EXISTS SourceID integer NOT NULL DEFAULT 0;
+ALTER TABLE REDSAlertData ADD COLUMN IF NOT EXISTS UnitAccountID integer NOT NULL DEFAULT 0;
+ALTER TABLE REDSAlertData ADD COLUMN IF NOT EXISTS Processed boolean NOT NULL DEFAULT false;
+
+-- Statements produced for an account.
+CREATE TABLE IF NOT EXISTS Statements (StatementID serial PRIMARY KEY);
+ALTER TABLE Statements ADD COLUMN IF NOT EXISTS ClientID integer NOT NULL DEFAULT 0;
+ALTER TABLE Statements ADD COLUMN IF NOT EXISTS UnitAccountID integer NOT NULL DEFAULT 0;
+ALTER TABLE Statements ADD COLUMN IF NOT EXISTS RefID integer NOT NULL DEFAULT 0;
+ALTER TABLE Statements ADD COLUMN IF NOT EXISTS RefType integer NOT NULL DEFAULT 0;
+ALTER TABLE Statements ADD COLUMN IF NOT EXISTS PreviousDate timestamp;
+ALTER TABLE Statements ADD COLUMN IF NOT EXISTS StatementDate timestamp;
+ALTER TABLE Statements ADD COLUMN IF NOT EXISTS StatementBLOB bytea;
+ALTER TABLE Statements ADD COLUMN IF NOT EXISTS CreatedBy integer;
+ALTER TABLE Statements ADD COLUMN IF NOT EXISTS LastModified timestamp;
+ALTER TABLE Statements ADD COLUMN IF NOT EXISTS ModifiedBy integer;
