@@ -1124,3 +1124,220 @@ BEGIN
     INSERT INTO Statements (StatementID, ClientID, UnitAccountID, RefID, RefType, PreviousDate, StatementDate, CreatedBy) VALUES ($1, $2, $3, $4, $5, $6, $7, $8);
   END IF;
 END $$;
+
+-- ===== ACH payment plans by bank (frmClientAndUnitAccountSelect, ACH file generation) =====
+
+-- The active plans drafted through a bank: those of the accounts whose group's (else the
+-- association's) ACH bank account is at that bank. PaymentPlanType 0 recurring, 1 one time.
+CREATE OR REPLACE FUNCTION ach_plans(BankID integer, ClientID integer, PaymentPlanType integer)
+RETURNS TABLE (ACHPaymentPlanID integer, ACHDefinitionID integer, UnitAccountID integer, UnitAccountNumber varchar, ClientID integer, ClientName varchar,
+               EIN varchar, ACHDescription varchar, GroupID integer, TAcctID integer, DefaultTransAccountID integer, PostingCodeID integer,
+               IsManual boolean, ManualAmount numeric, StartDate timestamp, EndDate timestamp, FromWeb boolean, Hold boolean, ACHCompanyID varchar,
+               LotNumber integer, UnitNumber varchar, UnitAddress1 varchar, Active boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT p.ACHPaymentPlanID, p.ACHDefinitionID, ua.UnitAccountID, ua.AccountNumber, c.ClientID, c.ClientName, c.EIN, c.ACHDescription,
+         COALESCE(u.GroupID, ua.GroupID), p.TAcctID, client_default_tacct(c.ClientID), p.PostingCodeID, p.IsManual, p.ManualAmount, p.StartDate, p.EndDate,
+         d.IsApiUser, ua.Hold OR ua.AccountingHold, a.ACHCompanyIDString, u.LotNumber, u.UnitNumber, u.Address1, NOT c.InActive
+  FROM ACHPaymentPlans p
+  JOIN ACHDefinitions d ON d.ACHDefinitionID = p.ACHDefinitionID AND d.IsActive AND NOT d.IsDeleted
+  JOIN UnitAccounts ua ON ua.UnitAccountID = p.UnitAccountID AND NOT ua.IsDeleted
+  JOIN Clients c ON c.ClientID = ua.ClientID AND NOT c.IsDeleted
+  LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  LEFT JOIN Groups g ON g.GroupID = COALESCE(u.GroupID, ua.GroupID)
+  JOIN Accounts a ON a.AccountID = COALESCE(NULLIF(g.ACHAccountID, 0),
+                      (SELECT x.AccountID FROM Accounts x WHERE x.ClientID = c.ClientID AND x.ACHAccount AND NOT x.IsDeleted ORDER BY x.AccountID LIMIT 1))
+  WHERE p.IsActive AND NOT p.IsDeleted AND p.PaymentPlanType = $3 AND a.BankID = $1 AND ($2 IS NULL OR c.ClientID = $2)
+  ORDER BY c.ClientID, d.IsApiUser, ua.AccountNumber
+$$;
+CREATE OR REPLACE FUNCTION GetACHUnitPaymentPlansByBank(BankID integer)
+RETURNS TABLE (ACHPaymentPlanID integer, ACHDefinitionID integer, UnitAccountID integer, UnitAccountNumber varchar, ClientID integer, ClientName varchar,
+               EIN varchar, ACHDescription varchar, GroupID integer, TAcctID integer, DefaultTransAccountID integer, PostingCodeID integer,
+               IsManual boolean, ManualAmount numeric, StartDate timestamp, EndDate timestamp, FromWeb boolean, Hold boolean, ACHCompanyID varchar,
+               LotNumber integer, UnitNumber varchar, UnitAddress1 varchar, Active boolean)
+LANGUAGE sql STABLE AS $$ SELECT * FROM ach_plans($1, NULL, 0) $$;
+CREATE OR REPLACE FUNCTION GetACHUnitPaymentAndPlansByBankByClient(BankID integer, ClientID integer)
+RETURNS TABLE (ACHPaymentPlanID integer, ACHDefinitionID integer, UnitAccountID integer, UnitAccountNumber varchar, ClientID integer, ClientName varchar,
+               EIN varchar, ACHDescription varchar, GroupID integer, TAcctID integer, DefaultTransAccountID integer, PostingCodeID integer,
+               IsManual boolean, ManualAmount numeric, StartDate timestamp, EndDate timestamp, FromWeb boolean, Hold boolean, ACHCompanyID varchar,
+               LotNumber integer, UnitNumber varchar, UnitAddress1 varchar, Active boolean)
+LANGUAGE sql STABLE AS $$ SELECT * FROM ach_plans($1, $2, 0) $$;
+CREATE OR REPLACE FUNCTION GetOneTimeACHUnitPaymentPlansByBank(BankID integer)
+RETURNS TABLE (ACHPaymentPlanID integer, ACHDefinitionID integer, UnitAccountID integer, UnitAccountNumber varchar, ClientID integer, ClientName varchar,
+               EIN varchar, ACHDescription varchar, GroupID integer, TAcctID integer, DefaultTransAccountID integer, PostingCodeID integer,
+               IsManual boolean, ManualAmount numeric, StartDate timestamp, EndDate timestamp, FromWeb boolean, Hold boolean, ACHCompanyID varchar,
+               LotNumber integer, UnitNumber varchar, UnitAddress1 varchar, Active boolean)
+LANGUAGE sql STABLE AS $$ SELECT * FROM ach_plans($1, NULL, 1) $$;
+CREATE OR REPLACE FUNCTION GetOneTimeACHUnitPaymentPlansByBankByClient(BankID integer, ClientID integer)
+RETURNS TABLE (ACHPaymentPlanID integer, ACHDefinitionID integer, UnitAccountID integer, UnitAccountNumber varchar, ClientID integer, ClientName varchar,
+               EIN varchar, ACHDescription varchar, GroupID integer, TAcctID integer, DefaultTransAccountID integer, PostingCodeID integer,
+               IsManual boolean, ManualAmount numeric, StartDate timestamp, EndDate timestamp, FromWeb boolean, Hold boolean, ACHCompanyID varchar,
+               LotNumber integer, UnitNumber varchar, UnitAddress1 varchar, Active boolean)
+LANGUAGE sql STABLE AS $$ SELECT * FROM ach_plans($1, $2, 1) $$;
+
+-- ===== Transaction account helpers =====
+
+-- The transaction ledgers: a payment code's charge code and a charge code's payment code (the
+-- code that undoes it).
+CREATE OR REPLACE FUNCTION GetPostingCodeFromPaymentID(PostingCodeID integer)
+RETURNS SETOF PostingCodes LANGUAGE sql STABLE AS $$
+  SELECT p.* FROM PostingCodes p WHERE NOT p.IsDeleted
+    AND (p.PostingCodeID = (SELECT o.ChargePostingCodeID FROM PostingCodes o WHERE o.PostingCodeID = $1) OR p.PaymentPostingCodeID = $1)
+  ORDER BY p.PostingCodeID LIMIT 1
+$$;
+CREATE OR REPLACE FUNCTION GetPostingCodeFromChargeID(PostingCodeID integer)
+RETURNS SETOF PostingCodes LANGUAGE sql STABLE AS $$
+  SELECT p.* FROM PostingCodes p WHERE NOT p.IsDeleted
+    AND (p.PostingCodeID = (SELECT o.PaymentPostingCodeID FROM PostingCodes o WHERE o.PostingCodeID = $1) OR p.ChargePostingCodeID = $1)
+  ORDER BY p.PostingCodeID LIMIT 1
+$$;
+
+-- Whether a transaction has a lockbox document of a kind (0 check image, 1 e-payment, 2 coupon).
+CREATE OR REPLACE FUNCTION HasBankDocument(ARTransactionID integer, DocType integer)
+RETURNS TABLE (HasDocument boolean) LANGUAGE sql STABLE AS $$
+  SELECT EXISTS (SELECT 1 FROM LinkARTransactionToLockboxDocument l WHERE l.ARTransactionID = $1 AND l.DocType = $2 AND NOT l.IsDeleted AND l.DocumentID > 0)
+$$;
+
+-- frmUnitAccountTransactionAccounts / frmTransferTransactions / the AP presenter: an account's
+-- transaction accounts with their balances.
+CREATE OR REPLACE FUNCTION LoadUnitTransactionAccountSummary(UnitAccountID integer)
+RETURNS TABLE (TAcctID integer, TAcctName varchar, IsDefault boolean, AccountNumber varchar, Balance numeric, DelinquencyStatus varchar,
+               AlternateStatus varchar, HasException boolean, MainModule integer)
+LANGUAGE sql STABLE AS $$
+  SELECT t.TAcctID, t.TAcctName, COALESCE(l.IsDefault, false), ua.AccountNumber, ua_balance(ua.UnitAccountID, NULL, t.TAcctID),
+         (CASE WHEN EXISTS (SELECT 1 FROM ARTransactions x WHERE x.UnitAccountID = ua.UnitAccountID AND x.TAcctID = t.TAcctID AND x.DelinquencyID > 0 AND NOT x.IsDeleted)
+               THEN 'In Delinquency' ELSE '' END)::varchar,
+         s.AlternateStatus, ua.AccountingHold, c.MainModule
+  FROM UnitAccounts ua JOIN Clients c ON c.ClientID = ua.ClientID
+  JOIN LinkClientToTransactionAccount l ON l.ClientID = ua.ClientID AND NOT COALESCE(l.IsDeleted, false)
+  JOIN TransactionAccounts t ON t.TAcctID = l.TAcctID AND NOT t.IsDeleted
+  LEFT JOIN AlternateStatuses s ON s.AlternateStatusID = ua.AlternateStatusID
+  WHERE ua.UnitAccountID = $1
+  ORDER BY COALESCE(l.IsDefault, false) DESC, t.TAcctName
+$$;
+
+-- frmSelectCOAClients: the associations a chart of accounts change may be copied to, each
+-- with whether it already has one of the accounts. The form hands over its filter on the
+-- accounts (a.AccountNumber = ...) as text.
+CREATE OR REPLACE FUNCTION LoadCOAPropagationClients(AccountFilter text)
+RETURNS TABLE (ClientID integer, ClientName varchar, "Exists" boolean) LANGUAGE plpgsql STABLE AS $$
+BEGIN
+  RETURN QUERY EXECUTE 'SELECT c.ClientID, c.ClientName::varchar, EXISTS (SELECT 1 FROM Accounts a WHERE a.ClientID = c.ClientID AND NOT a.IsDeleted '
+    || COALESCE($1, '') || ') FROM Clients c WHERE NOT c.IsDeleted ORDER BY c.ClientName';
+END $$;
+
+-- ===== Architectural setup of an association (frmChangeClientDetailsInfo) =====
+
+-- The architectural fee types; the association's posting code for each; the processes it uses.
+CREATE OR REPLACE FUNCTION LoadArchitecturalFeeTypes()
+RETURNS TABLE (FeeTypeID integer, FeeTypeName varchar)
+LANGUAGE sql STABLE AS $$ SELECT f.FeeTypeID, f.FeeTypeName FROM ArchitecturalFeeTypes f WHERE NOT f.IsDeleted ORDER BY f.FeeTypeName $$;
+CREATE OR REPLACE FUNCTION LoadArchitecturalClientFeeTypeSettings(ClientID integer)
+RETURNS TABLE (ClientID integer, FeeTypeID integer, PostingCodeID integer, PostingCode varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT s.ClientID, s.FeeTypeID, s.PostingCodeID, p.PostingCode FROM ClientArchitecturalFeeTypeSettings s
+  LEFT JOIN PostingCodes p ON p.PostingCodeID = s.PostingCodeID WHERE s.ClientID = $1 ORDER BY s.FeeTypeID
+$$;
+CREATE OR REPLACE FUNCTION LoadArchitecturalClientAssignments(ClientID integer)
+RETURNS TABLE (ClientID integer, ProcessID integer)
+LANGUAGE sql STABLE AS $$ SELECT a.ClientID, a.ProcessID FROM ClientArchitecturalAssignments a WHERE a.ClientID = $1 ORDER BY a.ProcessID $$;
+
+-- The association's own settings for an architectural process's stages dropped, so the
+-- process's master settings apply again.
+CREATE OR REPLACE FUNCTION ARC_ResetClientProcessToMasterSettings(ClientID integer, ProcessID integer, UserID integer)
+RETURNS void LANGUAGE sql AS $$
+  DELETE FROM ClientStageOverrides o WHERE o.ClientID = $1 AND o.StageID IN (SELECT s.StageID FROM NotificationStages s WHERE s.ProcessID = $2)
+$$;
+
+-- ===== Setup report (frmClientInfo) =====
+
+-- One row of checks on what an association's setup has and lacks: chart of accounts, banks,
+-- posting codes, vendors, billing, groups, homes, accounts and contacts, compliance.
+CREATE OR REPLACE FUNCTION SetupReportForClient(ClientID integer)
+RETURNS TABLE (MasterChartOfAccounts boolean, ClientChartOfAccounts boolean, HasBankAccount boolean, APBasis boolean, HasAPIfAccrual boolean,
+  ARBasis boolean, HasARIfAccrual boolean, HasIncomeAccount boolean, HasExpenseAccount boolean, HasEquityAccount boolean,
+  HasAtLeastOneAssignedBank boolean, PrimaryBankLinkAssigned boolean, BankHasRoutingNumber boolean, PrimaryBankLinkHasActiveAccountNumber boolean,
+  CheckStartingNumberSet boolean, HasACHAccount boolean, HasAcctCategories boolean, UsesAcctCategories boolean, BankHasName boolean,
+  BankHasMgmtCoID boolean, BankHasRemitAddr boolean, HasLockboxSetup boolean, HasTransactionAccount boolean, HasChargePostingCode boolean,
+  HasPaymentPostingCode boolean, PaymentPostingCodeHasLockboxCode boolean, ChargePostingCodeHasACHFlag boolean, HasFinePostingCode boolean,
+  HasDelinquencyProcessAssigned boolean, HasDelinquencyStage boolean, HasInterestProcess boolean, HasClientVendors boolean,
+  VendorAddressesAreGood boolean, HasVendorTaxIDs boolean, HasVendorActivityTypes boolean, AllVendorsAssignedToActivityType boolean,
+  HasBillingRecord boolean, HasCurrentBillingRecord boolean, CurrentBillingRecordsCoverAllUnits boolean, ForcedBudgetsHaveBudgets boolean,
+  ClientHasGroup boolean, GroupsHaveUnits boolean, UnitsHaveCurrentUnitAccounts boolean, UnitAccountsHavePrimaryOwners boolean,
+  UnitAccountsHaveAcctNumbers boolean, ContactsHaveMailingAddresses boolean, UnitsHaveAddresses boolean, HasLegalName boolean,
+  ClientHasOfficialAddress boolean, ClientHasBillingAddress boolean, IsAccrualAndHasAPGLAccount boolean, HasRetainedEarningsGLAccount boolean,
+  HasCostCentersIfForced boolean, HasNPComplianceID boolean, HasCompliancePostingCode boolean, HasComplianceTransactionAccount boolean,
+  HasViolationTemplates boolean, HasViolationTemplatesForClient boolean, HasNotificationProcess boolean, AllHaveNotificationStages boolean)
+LANGUAGE sql STABLE AS $$
+  WITH a AS (SELECT x.* FROM Accounts x WHERE x.ClientID = $1 AND NOT x.IsDeleted),
+       bk AS (SELECT b.* FROM Banks b WHERE NOT b.IsDeleted AND b.BankID IN (SELECT a.BankID FROM a WHERE a.BankID > 0)),
+       pc AS (SELECT p.* FROM PostingCodes p WHERE p.ClientID = $1 AND NOT p.IsDeleted),
+       v AS (SELECT w.* FROM Vendors w WHERE w.VendorID IN (SELECT va.VendorID FROM VendorAssignments va WHERE va.RefType = 1 AND va.RefID = $1)),
+       g AS (SELECT y.* FROM Groups y WHERE y.ClientID = $1 AND NOT y.IsDeleted),
+       u AS (SELECT z.* FROM Units z WHERE z.ClientID = $1 AND NOT z.IsDeleted AND NOT z.InActive),
+       ua AS (SELECT q.* FROM UnitAccounts q WHERE q.ClientID = $1 AND NOT q.IsDeleted AND q.IsCurrent),
+       br AS (SELECT r.* FROM BillingRecords r WHERE r.ClientID = $1 AND NOT r.IsDeleted),
+       t AS (SELECT k.AccountTypeID, lower(k.AccountType) AS kind FROM AccountTypes k)
+  SELECT EXISTS (SELECT 1 FROM Accounts m WHERE m.ClientID = 0 AND NOT m.IsDeleted),
+         EXISTS (SELECT 1 FROM a),
+         EXISTS (SELECT 1 FROM a WHERE a.BankID > 0),
+         c.APBasis <> 0,
+         c.APBasis = 0 OR c.APGLAccountID > 0,
+         c.ARBasis <> 0,
+         c.ARBasis = 0 OR EXISTS (SELECT 1 FROM a JOIN t ON t.AccountTypeID = a.AccountTypeID WHERE t.kind LIKE '%receivable%'),
+         EXISTS (SELECT 1 FROM a JOIN t ON t.AccountTypeID = a.AccountTypeID WHERE t.kind LIKE '%income%' OR t.kind LIKE '%revenue%'),
+         EXISTS (SELECT 1 FROM a JOIN t ON t.AccountTypeID = a.AccountTypeID WHERE t.kind LIKE '%expense%'),
+         EXISTS (SELECT 1 FROM a JOIN t ON t.AccountTypeID = a.AccountTypeID WHERE t.kind LIKE '%equity%'),
+         EXISTS (SELECT 1 FROM bk),
+         EXISTS (SELECT 1 FROM a WHERE a.BankID > 0 AND NOT a.Reserve),
+         EXISTS (SELECT 1 FROM bk) AND NOT EXISTS (SELECT 1 FROM bk WHERE COALESCE(bk.RoutingNumber, '') = ''),
+         EXISTS (SELECT 1 FROM a WHERE a.BankID > 0 AND NOT a.Reserve AND NOT a.Inactive AND COALESCE(a.BankAccountNumber, '') <> ''),
+         EXISTS (SELECT 1 FROM a WHERE a.BankID > 0 AND a.StartingCheckNumber > 0),
+         EXISTS (SELECT 1 FROM a WHERE a.ACHAccount),
+         EXISTS (SELECT 1 FROM AccountCategories ac WHERE ac.ClientID = $1 AND NOT ac.IsDeleted),
+         EXISTS (SELECT 1 FROM a WHERE a.AcctCategoryID > 0),
+         EXISTS (SELECT 1 FROM bk) AND NOT EXISTS (SELECT 1 FROM bk WHERE COALESCE(bk.Name, '') = ''),
+         EXISTS (SELECT 1 FROM bk) AND NOT EXISTS (SELECT 1 FROM bk WHERE COALESCE(bk.MgmtCoID, '') = ''),
+         EXISTS (SELECT 1 FROM bk) AND NOT EXISTS (SELECT 1 FROM bk WHERE COALESCE(bk.RemitAddress1, '') = ''),
+         EXISTS (SELECT 1 FROM pc WHERE pc.LockBoxFlag),
+         EXISTS (SELECT 1 FROM LinkClientToTransactionAccount l WHERE l.ClientID = $1 AND NOT COALESCE(l.IsDeleted, false)),
+         EXISTS (SELECT 1 FROM pc WHERE pc.Type = 0),
+         EXISTS (SELECT 1 FROM pc WHERE pc.Type = 1),
+         EXISTS (SELECT 1 FROM pc WHERE pc.Type = 1 AND COALESCE(pc.LockboxCode, '') <> ''),
+         EXISTS (SELECT 1 FROM pc WHERE pc.Type = 0 AND pc.ACHFlag),
+         c.CompliancePostingCodeID > 0 OR EXISTS (SELECT 1 FROM pc WHERE pc.Type = 0 AND (pc.PostingCode ILIKE '%fine%' OR pc.LineItemDescription ILIKE '%fine%')),
+         c.NPDelinquencyID > 0,
+         EXISTS (SELECT 1 FROM DelinquencyStages s WHERE s.ProcessID = c.NPDelinquencyID AND c.NPDelinquencyID > 0),
+         EXISTS (SELECT 1 FROM LinkClientToTransactionAccount l JOIN TransactionAccounts ta ON ta.TAcctID = l.TAcctID
+                 WHERE l.ClientID = $1 AND ta.InterestBearing AND NOT COALESCE(l.IsDeleted, false)),
+         EXISTS (SELECT 1 FROM v),
+         NOT EXISTS (SELECT 1 FROM v WHERE COALESCE(v.Address1, '') = '' OR COALESCE(v.City, '') = ''),
+         NOT EXISTS (SELECT 1 FROM v WHERE v.Requires1099 AND COALESCE(v.FedTaxID, v.EIN, '') = ''),
+         EXISTS (SELECT 1 FROM v WHERE COALESCE(v.PrimaryActivityType, '') <> ''),
+         NOT EXISTS (SELECT 1 FROM v WHERE COALESCE(v.PrimaryActivityType, '') = ''),
+         EXISTS (SELECT 1 FROM br),
+         EXISTS (SELECT 1 FROM br WHERE (br.StartDate IS NULL OR br.StartDate <= LOCALTIMESTAMP) AND (br.EndDate IS NULL OR br.EndDate >= LOCALTIMESTAMP)),
+         EXISTS (SELECT 1 FROM br WHERE (br.StartDate IS NULL OR br.StartDate <= LOCALTIMESTAMP) AND (br.EndDate IS NULL OR br.EndDate >= LOCALTIMESTAMP)) OR NOT EXISTS (SELECT 1 FROM u),
+         c.ForceBudgetedGL = 0 OR EXISTS (SELECT 1 FROM Budgets bu WHERE bu.ClientID = $1 AND NOT bu.IsDeleted),
+         EXISTS (SELECT 1 FROM g),
+         NOT EXISTS (SELECT 1 FROM g WHERE NOT EXISTS (SELECT 1 FROM u WHERE u.GroupID = g.GroupID)),
+         NOT EXISTS (SELECT 1 FROM u WHERE NOT EXISTS (SELECT 1 FROM ua WHERE ua.UnitID = u.UnitID)),
+         NOT EXISTS (SELECT 1 FROM ua WHERE NOT EXISTS (SELECT 1 FROM LinkContactToUnitAccount l WHERE l.UnitAccountID = ua.UnitAccountID AND l.IsPrimary AND NOT l.IsDeleted)),
+         NOT EXISTS (SELECT 1 FROM ua WHERE COALESCE(trim(ua.AccountNumber), '') = ''),
+         NOT EXISTS (SELECT 1 FROM ua JOIN LinkContactToUnitAccount l ON l.UnitAccountID = ua.UnitAccountID AND NOT l.IsDeleted
+                     JOIN Contacts k ON k.ContactID = l.ContactID WHERE NOT k.SameAsUnit AND COALESCE(k.Address1, '') = ''),
+         NOT EXISTS (SELECT 1 FROM u WHERE COALESCE(u.Address1, '') = ''),
+         COALESCE(c.LegalName, '') <> '',
+         COALESCE(c.OfficialAddress1, '') <> '',
+         COALESCE(c.BillingAddress1, '') <> '',
+         c.APBasis <> 0 AND c.APGLAccountID > 0,
+         c.RetainedEarningsGLAccountID > 0,
+         NOT c.CostCenters OR EXISTS (SELECT 1 FROM CostCenters cc WHERE cc.ClientID = $1 AND NOT cc.IsDeleted),
+         c.NPComplianceID > 0,
+         c.CompliancePostingCodeID > 0,
+         c.ComplianceTransactionAccountID > 0,
+         EXISTS (SELECT 1 FROM Templates tp WHERE NOT tp.IsDeleted AND tp.UsageType = 1),
+         EXISTS (SELECT 1 FROM Templates tp WHERE NOT tp.IsDeleted AND tp.UsageType = 1 AND tp.ClientID IN (0, $1)),
+         EXISTS (SELECT 1 FROM NotificationProcesses np WHERE NOT np.IsDeleted),
+         NOT EXISTS (SELECT 1 FROM NotificationProcesses np WHERE NOT np.IsDeleted AND NOT EXISTS (SELECT 1 FROM NotificationStages s WHERE s.ProcessID = np.ProcessID))
+  FROM Clients c WHERE c.ClientID = $1
+$$;

@@ -4,7 +4,7 @@
 -- program's SQL and the objects that load and save them read and write. Loaded by db/setup.sh after
 -- db/schema.sql.
 
--- Four tables first stood here in another form (other keys and columns); a database that holds
+-- Six tables first stood here in another form (other keys and columns); a database that holds
 -- that form gets them anew.
 DO $$
 BEGIN
@@ -20,6 +20,12 @@ BEGIN
   END IF;
   IF EXISTS (SELECT 1 FROM information_schema.columns WHERE table_schema = current_schema() AND table_name = 'linkcontacttocontactgroup' AND column_name = 'contacttype') THEN
     DROP TABLE LinkContactToContactGroup CASCADE;
+  END IF;
+  IF EXISTS (SELECT 1 FROM information_schema.columns WHERE table_schema = current_schema() AND table_name = 'achdefinitions' AND column_name = 'achdefid') THEN
+    DROP TABLE ACHDefinitions CASCADE;
+  END IF;
+  IF EXISTS (SELECT 1 FROM information_schema.columns WHERE table_schema = current_schema() AND table_name = 'achpaymentplans' AND column_name = 'paymentplanid') THEN
+    DROP TABLE ACHPaymentPlans CASCADE;
   END IF;
 END $$;
 
@@ -315,30 +321,32 @@ CREATE TABLE IF NOT EXISTS ApplicantLinks (
   IsDeleted boolean NOT NULL DEFAULT false
 );
 
--- ACH drafts of a homeowner account, and its payment plans (Bank: the management company's bank
--- that drafts them).
+-- ACH drafts of a homeowner account (the owner's bank account) and the plans drafted on them
+-- (PaymentPlanType 0 recurring, 1 one time; a manual amount or the account's charges).
 CREATE TABLE IF NOT EXISTS ACHDefinitions (
-  ACHDefID serial PRIMARY KEY,
+  ACHDefinitionID serial PRIMARY KEY,
   UnitAccountID integer NOT NULL,
-  ClientID integer NOT NULL DEFAULT 0,
-  BankID integer NOT NULL DEFAULT 0,
-  RoutingNumber varchar(20), AccountNumber varchar(50), AccountType integer NOT NULL DEFAULT 0,
-  NameOnAccount varchar(100), Amount numeric(19,4) NOT NULL DEFAULT 0,
-  FromWeb boolean NOT NULL DEFAULT false, OneTime boolean NOT NULL DEFAULT false,
-  StartDate timestamp, EndDate timestamp,
+  Name varchar(100),
+  ContactID integer NOT NULL DEFAULT 0,
+  AccountType integer NOT NULL DEFAULT 0,
+  RoutingNumber varchar(20), AccountNumber varchar(50), BankName varchar(100),
+  IsApiUser boolean NOT NULL DEFAULT false, UserName varchar(100),
   IsActive boolean NOT NULL DEFAULT true,
   CreatedBy integer, DateCreated timestamp DEFAULT LOCALTIMESTAMP, LastModified timestamp, ModifiedBy integer,
   IsDeleted boolean NOT NULL DEFAULT false
 );
 CREATE TABLE IF NOT EXISTS ACHPaymentPlans (
-  PaymentPlanID serial PRIMARY KEY,
+  ACHPaymentPlanID serial PRIMARY KEY,
   UnitAccountID integer NOT NULL,
-  ClientID integer NOT NULL DEFAULT 0,
-  ACHDefID integer NOT NULL DEFAULT 0,
-  BankID integer NOT NULL DEFAULT 0,
-  Amount numeric(19,4) NOT NULL DEFAULT 0,
-  OneTime boolean NOT NULL DEFAULT false,
-  DraftDate timestamp, StartDate timestamp, EndDate timestamp,
+  ACHDefinitionID integer NOT NULL DEFAULT 0,
+  Name varchar(100),
+  IsManual boolean NOT NULL DEFAULT false,
+  ManualAmount numeric(19,4) NOT NULL DEFAULT 0,
+  Distribution integer NOT NULL DEFAULT 0,
+  PaymentPlanType integer NOT NULL DEFAULT 0,
+  PostingCodeID integer NOT NULL DEFAULT 0,
+  TAcctID integer NOT NULL DEFAULT 0,
+  StartDate timestamp, EndDate timestamp,
   IsActive boolean NOT NULL DEFAULT true,
   CreatedBy integer, DateCreated timestamp DEFAULT LOCALTIMESTAMP, LastModified timestamp, ModifiedBy integer,
   IsDeleted boolean NOT NULL DEFAULT false

@@ -341,3 +341,43 @@ ALTER TABLE Statements ADD COLUMN IF NOT EXISTS StatementBLOB bytea;
 ALTER TABLE Statements ADD COLUMN IF NOT EXISTS CreatedBy integer;
 ALTER TABLE Statements ADD COLUMN IF NOT EXISTS LastModified timestamp;
 ALTER TABLE Statements ADD COLUMN IF NOT EXISTS ModifiedBy integer;
+
+-- Lockbox documents (check images, coupons) linked to AR transactions.
+CREATE TABLE IF NOT EXISTS LinkARTransactionToLockboxDocument (ID serial PRIMARY KEY);
+ALTER TABLE LinkARTransactionToLockboxDocument ADD COLUMN IF NOT EXISTS ARTransactionID integer NOT NULL DEFAULT 0;
+ALTER TABLE LinkARTransactionToLockboxDocument ADD COLUMN IF NOT EXISTS DocumentID integer NOT NULL DEFAULT 0;
+ALTER TABLE LinkARTransactionToLockboxDocument ADD COLUMN IF NOT EXISTS DocType integer NOT NULL DEFAULT 0;
+ALTER TABLE LinkARTransactionToLockboxDocument ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+-- Architectural fee types, an association's posting code for each, the architectural processes
+-- it uses, and the stages of notification processes.
+CREATE TABLE IF NOT EXISTS ArchitecturalFeeTypes (FeeTypeID serial PRIMARY KEY);
+ALTER TABLE ArchitecturalFeeTypes ADD COLUMN IF NOT EXISTS FeeTypeName varchar(100);
+ALTER TABLE ArchitecturalFeeTypes ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+CREATE TABLE IF NOT EXISTS ClientArchitecturalFeeTypeSettings (ID serial PRIMARY KEY);
+ALTER TABLE ClientArchitecturalFeeTypeSettings ADD COLUMN IF NOT EXISTS ClientID integer NOT NULL DEFAULT 0;
+ALTER TABLE ClientArchitecturalFeeTypeSettings ADD COLUMN IF NOT EXISTS FeeTypeID integer NOT NULL DEFAULT 0;
+ALTER TABLE ClientArchitecturalFeeTypeSettings ADD COLUMN IF NOT EXISTS PostingCodeID integer NOT NULL DEFAULT 0;
+CREATE TABLE IF NOT EXISTS ClientArchitecturalAssignments (ID serial PRIMARY KEY);
+ALTER TABLE ClientArchitecturalAssignments ADD COLUMN IF NOT EXISTS ClientID integer NOT NULL DEFAULT 0;
+ALTER TABLE ClientArchitecturalAssignments ADD COLUMN IF NOT EXISTS ProcessID integer NOT NULL DEFAULT 0;
+CREATE TABLE IF NOT EXISTS NotificationStages (StageID serial PRIMARY KEY);
+ALTER TABLE NotificationStages ADD COLUMN IF NOT EXISTS ProcessID integer NOT NULL DEFAULT 0;
+
+-- An account's exceptions and alternate statuses, shown with its transaction accounts.
+CREATE TABLE IF NOT EXISTS AlternateStatuses (AlternateStatusID serial PRIMARY KEY);
+ALTER TABLE AlternateStatuses ADD COLUMN IF NOT EXISTS AlternateStatus varchar(100);
+ALTER TABLE ARTransactions ADD COLUMN IF NOT EXISTS DelinquencyID integer NOT NULL DEFAULT 0;
+
+-- Billing records of an association (which homes they bill, until when); budgets.
+CREATE TABLE IF NOT EXISTS BillingRecords (BillingRecordID serial PRIMARY KEY);
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS ClientID integer NOT NULL DEFAULT 0;
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS StartDate timestamp;
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS EndDate timestamp;
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+CREATE TABLE IF NOT EXISTS Budgets (BudgetID serial PRIMARY KEY);
+ALTER TABLE Budgets ADD COLUMN IF NOT EXISTS ClientID integer NOT NULL DEFAULT 0;
+ALTER TABLE Budgets ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+CREATE TABLE IF NOT EXISTS NotificationProcesses (ProcessID serial PRIMARY KEY);
+ALTER TABLE NotificationProcesses ADD COLUMN IF NOT EXISTS ProcessType integer NOT NULL DEFAULT 0;
+ALTER TABLE NotificationProcesses ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
