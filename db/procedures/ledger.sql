@@ -4,43 +4,7 @@
 -- columns of the same name. Each is written from what its callers send and read. Loaded by
 -- db/setup.sh after db/schema.sql.
 
--- The first day of the fiscal year that holds the given day, for a client whose year starts in FYStartMonth.
-CREATE OR REPLACE FUNCTION ledger_fystart(ClientID integer, Day timestamp) RETURNS timestamp
-LANGUAGE sql STABLE AS $$
-  SELECT make_timestamp(extract(year FROM $2)::int - CASE WHEN extract(month FROM $2) < c.FYStartMonth THEN 1 ELSE 0 END,
-                        greatest(c.FYStartMonth, 1), 1, 0, 0, 0)
-  FROM Clients c WHERE c.ClientID = $1
-$$;
-
--- frmChartofAccounts / frmMasterChartOfAccounts: the client's accounts with their type, category and
--- balances (all time, and this fiscal year), each positive on the account type's normal side.
-CREATE OR REPLACE FUNCTION LoadChartOfAccountsWithFY(ClientID integer)
-RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer,
-  AccountType varchar, DebitPositive boolean, AcctCategoryID integer, CategoryName varchar, DisplayOrder integer,
-  ParentID integer, Description text, IsBankLink boolean, BankID integer, BankAccountNumber varchar,
-  CheckNumberSeries integer, StartingCheckNumber integer, ACHAccount boolean, ACHCompanyIDString varchar,
-  ShowBankAddress boolean, ShowLocation boolean, ShowFractional boolean, ShowAccountName boolean, UseName boolean,
-  UseOther boolean, OtherName varchar, Reserve boolean, TransferToReserve boolean, OverrideDigitalSignature boolean,
-  ThresholdAmount numeric, BankAccountRequestID integer, Inactive boolean, Balance numeric, FYBalance numeric)
-LANGUAGE sql STABLE AS $$
-  SELECT a.AccountID, a.ClientID, a.AccountNumber, a.AccountName, a.AccountTypeID, t.AccountType, coalesce(t.DebitPositive, true),
-    a.AcctCategoryID, c.CategoryName, a.DisplayOrder, a.ParentID, a.Description, a.IsBankLink, a.BankID, a.BankAccountNumber,
-    a.CheckNumberSeries, a.StartingCheckNumber, a.ACHAccount, a.ACHCompanyIDString, a.ShowBankAddress, a.ShowLocation,
-    a.ShowFractional, a.ShowAccountName, a.UseName, a.UseOther, a.OtherName, a.Reserve, a.TransferToReserve,
-    a.OverrideDigitalSignature, a.ThresholdAmount, a.BankAccountRequestID, a.Inactive,
-    coalesce(sum(CASE WHEN g.Debit = coalesce(t.DebitPositive, true) THEN g.Amount ELSE -g.Amount END), 0),
-    coalesce(sum(CASE WHEN g.PostingDate < ledger_fystart(a.ClientID, LOCALTIMESTAMP) THEN 0
-                      WHEN g.Debit = coalesce(t.DebitPositive, true) THEN g.Amount ELSE -g.Amount END), 0)
-  FROM Accounts a
-  LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
-  LEFT JOIN AccountCategories c ON c.AcctCategoryID = a.AcctCategoryID
-  LEFT JOIN GeneralLedger g ON g.AccountID = a.AccountID AND NOT g.IsDeleted
-  WHERE a.ClientID = $1 AND NOT a.IsDeleted
-  GROUP BY a.AccountID, t.AccountType, t.DebitPositive, c.CategoryName
-  ORDER BY a.AccountNumber
-$$;
-
--- frmChartofAccounts: the chart's accounts (AccountID, AccountNumber, AccountName) for a selection list.
+-- frmSelectAccounts: the client's accounts to choose from.
 CREATE OR REPLACE FUNCTION LoadChartOfAccounts(ClientID integer)
 RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer,
   AccountType varchar, AcctCategoryID integer, CategoryName varchar, DisplayOrder integer, ParentID integer,
@@ -92,10 +56,10 @@ LANGUAGE sql STABLE AS $$
   WHERE g.TransactionID = $1 AND NOT g.IsDeleted ORDER BY g.Debit DESC, g.GLID
 $$;
 
--- frmAccountCategories: the client's account categories.
+-- frmAccountCategories: the client's account categories and the master ones (ClientID 0).
 CREATE OR REPLACE FUNCTION LoadAccountCategories(ClientID integer)
 RETURNS SETOF AccountCategories LANGUAGE sql STABLE AS $$
-  SELECT * FROM AccountCategories c WHERE c.ClientID = $1 AND NOT c.IsDeleted ORDER BY c.DisplayOrder, c.CategoryName
+  SELECT * FROM AccountCategories c WHERE c.ClientID IN ($1, 0) AND NOT c.IsDeleted ORDER BY c.DisplayOrder, c.CategoryName
 $$;
 
 -- AccountCategory.Save: insert (AcctCategoryID 0) or update; IsDeleted flags it; the id comes back in NewID.
