@@ -559,3 +559,763 @@ LANGUAGE sql AS $$
   WHERE o.UnitAccountID = p_unitaccountid AND (COALESCE(p_tacctid, 0) = 0 OR o.TAcctID = p_tacctid) AND o.Amount < 0 AND o.OpenAmount < 0
   ORDER BY t.PostingDate, t.ARTransactionID;
 $$;
+
+-- ===================================================================== homeowner ACH and positive pay
+
+-- frmACHDefinitions: the ACH definitions of a homeowner account (ACHDefinition(row)).
+CREATE OR REPLACE FUNCTION LoadACHDefinitions(p_unitaccountid integer)
+RETURNS TABLE (ACHDefinitionID integer, UnitAccountID integer, Name varchar, ContactID integer, AccountType integer, RoutingNumber varchar, AccountNumber varchar,
+               IsActive boolean, BankName varchar, IsApiUser boolean, UserName varchar, CreatedBy integer)
+LANGUAGE sql AS $$
+  SELECT d.ACHDefinitionID, d.UnitAccountID, d.Name, d.ContactID, d.AccountType, d.RoutingNumber, d.AccountNumber, COALESCE(d.IsActive, true),
+         d.BankName, COALESCE(d.IsApiUser, false), d.UserName, d.CreatedBy
+  FROM ACHDefinitions d WHERE d.UnitAccountID = p_unitaccountid AND NOT COALESCE(d.IsDeleted, false) ORDER BY d.Name, d.ACHDefinitionID;
+$$;
+
+-- frmACHDefinitions (Delete): the definition and its payment plans leave the lists.
+CREATE OR REPLACE FUNCTION DeleteACHDefinition(p_achdefinitionid integer, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE ACHPaymentPlans SET IsDeleted = true, IsActive = false WHERE ACHDefinitionID = p_achdefinitionid;
+  UPDATE ACHDefinitions SET IsDeleted = true, IsActive = false, LastModified = LOCALTIMESTAMP, ModifiedBy = p_userid WHERE ACHDefinitionID = p_achdefinitionid;
+$$;
+
+-- frmRefund: how many active ACH definitions a homeowner account has.
+CREATE OR REPLACE FUNCTION UnitAccountACHCount(p_unitaccountid integer)
+RETURNS TABLE (ACHCount integer) LANGUAGE sql AS $$
+  SELECT count(*)::integer FROM ACHDefinitions d WHERE d.UnitAccountID = p_unitaccountid AND COALESCE(d.IsActive, true) AND NOT COALESCE(d.IsDeleted, false);
+$$;
+
+-- frmDXACHPaymentPlan: the transaction accounts a client's ACH payment plans may pay.
+CREATE OR REPLACE FUNCTION LoadClientACHTransactionAccounts(p_clientid integer)
+RETURNS TABLE (TAcctID integer, TAcctName varchar, ClientID integer)
+LANGUAGE sql AS $$
+  SELECT ta.TAcctID, ta.TAcctName, ta.ClientID FROM TransactionAccounts ta
+  WHERE (ta.ClientID = p_clientid OR ta.ClientID IS NULL OR ta.ClientID = 0) AND NOT COALESCE(ta.IsDeleted, false) ORDER BY ta.TAcctID;
+$$;
+
+-- 070 ClientCouponOutput: the homeowner accounts of a client on active ACH on a date (left off coupons).
+CREATE OR REPLACE FUNCTION LoadClientACHDefinitions(p_clientid integer, p_validdate timestamp)
+RETURNS TABLE (UnitAccountID integer, ACHDefinitionID integer, ACHPaymentPlanID integer, PostingCodeID integer, TAcctID integer)
+LANGUAGE sql AS $$
+  SELECT d.UnitAccountID, d.ACHDefinitionID, p.ACHPaymentPlanID, p.PostingCodeID, p.TAcctID
+  FROM ACHDefinitions d JOIN UnitAccounts ua ON ua.UnitAccountID = d.UnitAccountID
+  JOIN ACHPaymentPlans p ON p.ACHDefinitionID = d.ACHDefinitionID AND COALESCE(p.IsActive, true) AND NOT COALESCE(p.IsDeleted, false)
+  WHERE ua.ClientID = p_clientid AND COALESCE(d.IsActive, true) AND NOT COALESCE(d.IsDeleted, false)
+    AND (p_validdate IS NULL OR (COALESCE(p.StartDate, p_validdate) <= p_validdate AND COALESCE(p.EndDate, p_validdate) >= p_validdate))
+  ORDER BY d.UnitAccountID;
+$$;
+
+-- 070 ACHFileGeneration: a client's homeowner accounts with their open balance by transaction
+-- account and posting code up to the ACH date.
+CREATE OR REPLACE FUNCTION GetACHOpenBalancesByClient(p_clientid integer, p_enddate timestamp)
+RETURNS TABLE (ARTransactionID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer, PostingDate timestamp, Amount numeric(19,4), Balance numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT d.ARTransactionID, d.UnitAccountID, d.TAcctID, d.PostingCodeID, d.CostCenterID, d.PostingDate, d.Amount, d.Amount
+  FROM payments_open_debits(p_clientid, NULL) d WHERE p_enddate IS NULL OR d.PostingDate <= p_enddate
+  ORDER BY d.UnitAccountID, d.Precedence, d.PostingDate;
+$$;
+
+-- 070 ACHPostingProcess: the open balances of the charges an ACH batch pays (table input
+-- @ArTransactionIDs: the stand-in hands a table input over as an array of its IDs).
+CREATE OR REPLACE FUNCTION GetACHOpenBalancesForProcessByARTransactionIDs(p_ids integer[] DEFAULT NULL)
+RETURNS TABLE (ARTransactionID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, ChargePostingCodeID integer, CostCenterID integer,
+               PostingDate timestamp, Amount numeric(19,4), DebitGLAcctID integer, CreditGLAcctID integer)
+LANGUAGE sql AS $$
+  SELECT o.ARTransactionID, o.UnitAccountID, o.TAcctID, o.PostingCodeID, o.PostingCodeID, o.CostCenterID, o.PostingDate, o.OpenAmount, o.DebitGLAccountID, o.CreditGLAccountID
+  FROM payments_open_items() o WHERE o.Amount > 0 AND (p_ids IS NULL OR o.ARTransactionID = ANY (p_ids));
+$$;
+
+-- A batch's totals: ta/tc all payments, uta/utc those not yet committed.
+CREATE OR REPLACE FUNCTION payments_ach_batches(p_payment boolean)
+RETURNS TABLE (ACHBatchID integer, ACHBatchName varchar, ACHBatchDate timestamp, ACHReverseFileDate timestamp, ACHFileTime varchar, BankID integer, BankName varchar,
+               ta numeric(19,4), tc integer, uta numeric(19,4), utc integer)
+LANGUAGE sql AS $$
+  SELECT b.ACHBatchID, b.ACHBatchName, b.ACHBatchDate, b.ACHReverseFileDate, b.ACHFileTime, b.BankID, bk.Name,
+         COALESCE(sum(p.Amount), 0), count(p.ACHBatchPaymentID)::integer,
+         COALESCE(sum(p.Amount) FILTER (WHERE NOT p.Committed), 0), (count(p.ACHBatchPaymentID) FILTER (WHERE NOT p.Committed))::integer
+  FROM ACHBatch b LEFT JOIN Banks bk ON bk.BankID = b.BankID
+  LEFT JOIN ACHBatchPayments p ON p.ACHBatchID = b.ACHBatchID AND NOT p.IsDeleted
+  WHERE NOT b.IsDeleted AND NOT b.Committed AND NOT p_payment
+  GROUP BY b.ACHBatchID, bk.Name
+  UNION ALL
+  SELECT b.ACHBatchID, b.ACHBatchName, b.ACHBatchDate, b.ACHReverseFileDate, b.ACHFileTime, b.BankID, bk.Name,
+         COALESCE(sum(i.Amount), 0), count(i.ACHBatchItemID)::integer,
+         COALESCE(sum(i.Amount) FILTER (WHERE NOT i.Committed), 0), (count(i.ACHBatchItemID) FILTER (WHERE NOT i.Committed))::integer
+  FROM PaymentACHBatch b LEFT JOIN Banks bk ON bk.BankID = b.BankID
+  LEFT JOIN PaymentACHBatchItems i ON i.ACHBatchID = b.ACHBatchID AND NOT i.IsDeleted
+  WHERE NOT b.IsDeleted AND NOT b.Committed AND p_payment
+  GROUP BY b.ACHBatchID, bk.Name
+  ORDER BY 3, 1;
+$$;
+
+-- frmACHPendingBatches: homeowner ACH batches generated and not yet posted.
+CREATE OR REPLACE FUNCTION LoadPendingACHBatches()
+RETURNS TABLE (ACHBatchID integer, ACHBatchName varchar, ACHBatchDate timestamp, ACHReverseFileDate timestamp, ACHFileTime varchar, BankID integer, BankName varchar,
+               ta numeric(19,4), tc integer, uta numeric(19,4), utc integer)
+LANGUAGE sql AS $$ SELECT * FROM payments_ach_batches(false) $$;
+
+-- frmACHPendingBatches (outgoing): vendor payment ACH batches not yet committed.
+CREATE OR REPLACE FUNCTION LoadPendingACHPaymentBatches()
+RETURNS TABLE (ACHBatchID integer, ACHBatchName varchar, ACHBatchDate timestamp, ACHReverseFileDate timestamp, ACHFileTime varchar, BankID integer, BankName varchar,
+               ta numeric(19,4), tc integer, uta numeric(19,4), utc integer)
+LANGUAGE sql AS $$ SELECT * FROM payments_ach_batches(true) $$;
+
+-- frmACHPendingBatches / ACHPostingProcess: the payments of a homeowner ACH batch.
+CREATE OR REPLACE FUNCTION LoadACHBatchItems(p_achbatchid integer)
+RETURNS TABLE (ACHBatchPaymentID integer, ACHBatchID integer, ACHBatchDate timestamp, BankName varchar, ClientID integer, ClientName varchar, UnitAccountID integer,
+               AccountNumber varchar, GroupID integer, ARTransactionID integer, AccountingBasis integer, PostingCodeID integer, ChargePostingCodeID integer,
+               TacctID integer, CostCenterID integer, PostingDate timestamp, Amount numeric(19,4), Description varchar, DebitGLAcctID integer, CreditGLAcctID integer,
+               ACHPaymentPlanID integer, ACHDefinitionID integer, Committed boolean, TotalAP numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT p.ACHBatchPaymentID, p.ACHBatchID, b.ACHBatchDate, bk.Name, p.ClientID, c.ClientName, p.UnitAccountID, ua.AccountNumber, ua.GroupID, p.ARTransactionID,
+         p.AccountingBasis, p.PostingCodeID, t.PostingCodeID, p.TAcctID, p.CostCenterID, p.PostingDate, p.Amount, p.Description, pc.DebitGLAcctID, pc.CreditGLAcctID,
+         p.ACHPaymentPlanID, p.ACHDefinitionID, p.Committed,
+         (SELECT COALESCE(sum(a.Amount), 0) FROM AppliedPayments a WHERE a.ARTransChargeID = p.ARTransactionID AND NOT COALESCE(a.IsDeleted, false))
+  FROM ACHBatchPayments p JOIN ACHBatch b ON b.ACHBatchID = p.ACHBatchID LEFT JOIN Banks bk ON bk.BankID = b.BankID
+  LEFT JOIN Clients c ON c.ClientID = p.ClientID LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = p.UnitAccountID
+  LEFT JOIN PostingCodes pc ON pc.PostingCodeID = p.PostingCodeID LEFT JOIN ARTransactions t ON t.ARTransactionID = p.ARTransactionID
+  WHERE p.ACHBatchID = p_achbatchid AND NOT p.IsDeleted
+  ORDER BY c.ClientName, ua.AccountNumber, p.ACHBatchPaymentID;
+$$;
+
+-- frmACHPendingBatches (Clear): the batch and its payments are dropped, none was posted.
+CREATE OR REPLACE FUNCTION ClearACHBatch(p_achbatchid integer, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE ACHBatchPayments SET IsDeleted = true WHERE ACHBatchID = p_achbatchid AND NOT Committed;
+  UPDATE ACHBatch SET IsDeleted = true WHERE ACHBatchID = p_achbatchid;
+$$;
+
+-- 070 ACHPostingProcess: the posted batch is committed.
+CREATE OR REPLACE FUNCTION CommitACHBatch(p_achbatchid integer, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE ACHBatchPayments SET Committed = true WHERE ACHBatchID = p_achbatchid AND NOT IsDeleted;
+  UPDATE ACHBatch SET Committed = true WHERE ACHBatchID = p_achbatchid;
+$$;
+
+-- frmACHPendingBatches (after posting): how many items of the batch were not posted (0 homeowner, 1 vendor batch).
+CREATE OR REPLACE FUNCTION CheckACHBatchPost(p_achbatchid integer, p_batchtype integer)
+RETURNS TABLE (NotPosted integer) LANGUAGE sql AS $$
+  SELECT CASE WHEN p_batchtype = 1
+              THEN (SELECT count(*) FROM PaymentACHBatchItems i WHERE i.ACHBatchID = p_achbatchid AND NOT i.IsDeleted AND NOT i.Committed)
+              ELSE (SELECT count(*) FROM ACHBatchPayments p WHERE p.ACHBatchID = p_achbatchid AND NOT p.IsDeleted AND NOT p.Committed) END::integer;
+$$;
+
+-- 070 ACHFileGeneration: a bank's NACHA header overrides (NonStandardACHSetting(row)).
+CREATE OR REPLACE FUNCTION LoadNonStandardACHSettings(p_bankid integer)
+RETURNS SETOF NonStandardACHSettings LANGUAGE sql AS $$
+  SELECT * FROM NonStandardACHSettings WHERE BankID = p_bankid ORDER BY ID;
+$$;
+
+-- Telmevia frmMain (one-time ACH): the clients on a bank's accounts with homeowners on ACH.
+CREATE OR REPLACE FUNCTION GetOneTimeACHClientsPerBank(p_bankid integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, BankID integer, Active text, ACHCount integer)
+LANGUAGE sql AS $$
+  SELECT c.ClientID, c.ClientName, p_bankid, b.ACHClientsActive,
+         (SELECT count(*) FROM ACHDefinitions d JOIN UnitAccounts ua ON ua.UnitAccountID = d.UnitAccountID
+          WHERE ua.ClientID = c.ClientID AND COALESCE(d.IsActive, true) AND NOT COALESCE(d.IsDeleted, false))::integer
+  FROM Clients c LEFT JOIN Banks b ON b.BankID = p_bankid
+  WHERE EXISTS (SELECT 1 FROM Accounts a WHERE a.ClientID = c.ClientID AND a.BankID = p_bankid) AND NOT c.IsDeleted
+  ORDER BY c.ClientName;
+$$;
+
+-- Positive pay: the checks of a bank's accounts written (or voided) since a date and not yet sent.
+CREATE OR REPLACE FUNCTION LoadPaymentsForPositivePayOutput(p_bankid integer, p_startdate timestamp)
+RETURNS TABLE (PaymentID integer, PaymentType integer, PaymentGLAccountID integer, CheckNumber varchar, Amount numeric(19,4), PaymentDate timestamp, CheckDate timestamp,
+               PayeeName varchar, Voided boolean, BankAccountNumber varchar, BranchIdentifier varchar)
+LANGUAGE sql AS $$
+  SELECT p.PaymentID, p.PaymentType, p.PaymentGLAccountID, p.CheckNumber, p.Amount, p.PaymentDate, p.PaymentDate, p.PayeeName, COALESCE(p.Voided, false),
+         a.BankAccountNumber, b.BranchIdentifier
+  FROM Payments p JOIN Accounts a ON a.AccountID = p.PaymentGLAccountID LEFT JOIN Banks b ON b.BankID = a.BankID
+  WHERE a.BankID = p_bankid AND p.PaymentDate >= p_startdate AND NOT COALESCE(p.IsDeleted, false)
+    AND NOT EXISTS (SELECT 1 FROM PosPayItems i JOIN PosPayFiles f ON f.PosPayFileID = i.PosPayFileID AND NOT f.IsDeleted WHERE i.PaymentID = p.PaymentID)
+  ORDER BY p.PaymentDate, p.CheckNumber;
+$$;
+
+-- Positive pay: a new file of a bank; output NewID.
+CREATE OR REPLACE FUNCTION CreatePosPayFile(p_bankid integer, p_rundate timestamp, p_startdate timestamp, p_userid integer)
+RETURNS TABLE (NewID integer) LANGUAGE sql AS $$
+  INSERT INTO PosPayFiles (BankID, RunDate, StartDate, CreatedBy) VALUES (p_bankid, p_rundate, p_startdate, p_userid) RETURNING PosPayFileID;
+$$;
+
+-- Positive pay: a payment written to a file.
+CREATE OR REPLACE FUNCTION SavePosPayItem(p_paymentid integer, p_pospayfileid integer)
+RETURNS void LANGUAGE sql AS $$
+  INSERT INTO PosPayItems (PosPayFileID, PaymentID) VALUES (p_pospayfileid, p_paymentid);
+$$;
+
+-- Positive pay / frmPosPayBatches: a file rolled back, its payments free for the next file.
+CREATE OR REPLACE FUNCTION ClearPositivePayFile(p_pospayfileid integer, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  DELETE FROM PosPayItems WHERE PosPayFileID = p_pospayfileid;
+  UPDATE PosPayFiles SET IsDeleted = true WHERE PosPayFileID = p_pospayfileid;
+$$;
+
+CREATE OR REPLACE FUNCTION GetPositivePayFileConfigByOutputType(p_outputtype integer)
+RETURNS SETOF PositivePayFileConfigs LANGUAGE sql AS $$
+  SELECT * FROM PositivePayFileConfigs WHERE OutputType = p_outputtype;
+$$;
+
+CREATE OR REPLACE FUNCTION GetPositivePayFileColumnsByOutputType(p_outputtype integer)
+RETURNS TABLE (ColumnID integer, "position" integer, ColumnName varchar, DisplayName varchar, ValueMaxLength integer, PadCharacter varchar, PadLeftRight integer,
+               FormatString varchar, ReplacementValueCount integer)
+LANGUAGE sql AS $$
+  SELECT c.ColumnID, c.Position, c.ColumnName, c.DisplayName, c.ValueMaxLength, c.PadCharacter, c.PadLeftRight, c.FormatString,
+         (SELECT count(*) FROM PositivePayFileColumnValueReplacements r WHERE r.ColumnID = c.ColumnID)::integer
+  FROM PositivePayFileColumns c WHERE c.OutputType = p_outputtype ORDER BY c.Position;
+$$;
+
+CREATE OR REPLACE FUNCTION GetPositivePayFileConfigColumnValueReplacements(p_columnid integer)
+RETURNS TABLE (TextToFind varchar, TextToReplace varchar) LANGUAGE sql AS $$
+  SELECT r.TextToFind, r.TextToReplace FROM PositivePayFileColumnValueReplacements r WHERE r.ColumnID = p_columnid ORDER BY r.ReplacementID;
+$$;
+
+-- Scheduled positive pay (QUAVENO): checks written or voided since the last run that the bank has not been sent.
+CREATE OR REPLACE FUNCTION SCHED_QUAVENOPositivePay(p_lastrundate timestamp)
+RETURNS TABLE (PaymentID integer, PaymentType integer, PaymentGLAccountID integer, CheckNumber varchar, Amount numeric(19,4), PaymentDate timestamp, Voided boolean, PayeeName varchar)
+LANGUAGE sql AS $$
+  SELECT p.PaymentID, p.PaymentType, p.PaymentGLAccountID, p.CheckNumber, p.Amount, p.PaymentDate, COALESCE(p.Voided, false), p.PayeeName
+  FROM Payments p
+  WHERE NOT COALESCE(p.IsDeleted, false) AND p.DateCreated >= COALESCE(p_lastrundate, '-infinity')
+    AND ((NOT COALESCE(p.Voided, false) AND NOT COALESCE(p.PosPaySent, false)) OR (COALESCE(p.Voided, false) AND NOT COALESCE(p.PosPayVoidSent, false)))
+  ORDER BY p.PaymentID;
+$$;
+
+-- The payment was sent to the bank's positive pay (as issued, or as void).
+CREATE OR REPLACE FUNCTION SetQUAVENOPosPay(p_paymentid integer, p_voided boolean DEFAULT false)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE Payments SET PosPaySent = true, PosPayVoidSent = PosPayVoidSent OR COALESCE(p_voided, false) WHERE PaymentID = p_paymentid;
+$$;
+CREATE OR REPLACE FUNCTION SetQUAVENOPosPay(p_paymentid integer, p_voided integer)
+RETURNS void LANGUAGE sql AS $$ SELECT SetQUAVENOPosPay(p_paymentid, p_voided <> 0) $$;
+
+-- ===================================================================== delinquency
+
+-- Owner name, address and sort keys of a homeowner account, as the delinquency lists show them.
+CREATE OR REPLACE FUNCTION payments_delinquency_rows()
+RETURNS TABLE (DelinquencyID integer, ClientID integer, ClientName varchar, GroupID integer, UnitID integer, UnitAccountID integer, AccountNumber varchar,
+               Owner varchar, Address varchar, ProcessID integer, ProcessName varchar, StageID integer, StageName varchar, StageCode varchar, TAcctID integer,
+               DelinquencyDate timestamp, AsOfDate timestamp, NextActionDate timestamp, Closed integer, DateClosed timestamp, VendorID integer,
+               ManualProcessOnly boolean, ManualReasonID integer, ManualProcessReason varchar, IsDeleted boolean, IsCurrent boolean, CurrentBal numeric(19,4),
+               LastPaymentDate timestamp, LastPaymentAmount numeric(19,4), LotNumberSort integer, UnitNumberSort varchar, AddressSort varchar, DivisionID integer)
+LANGUAGE sql AS $$
+  SELECT d.DelinquencyID, d.ClientID, c.ClientName, d.GroupID, COALESCE(d.UnitID, ua.UnitID), d.UnitAccountID, ua.AccountNumber,
+         payments_owner_name(d.UnitAccountID), u.Address1, d.ProcessID, p.ProcessName, d.StageID, s.StageName, s.StageCode, d.TAcctID,
+         d.DelinquencyDate, d.AsOfDate, d.NextActionDate, COALESCE(d.Closed, 0), d.DateClosed, d.VendorID,
+         COALESCE(d.ManualProcessOnly, false), d.ManualReasonID, r.ReasonText, COALESCE(d.IsDeleted, false), COALESCE(ua.IsCurrent, true),
+         COALESCE((SELECT sum(t.Amount) FROM ARTransactions t WHERE t.UnitAccountID = d.UnitAccountID AND NOT COALESCE(t.IsDeleted, false)
+                     AND (d.TAcctID IS NULL OR d.TAcctID = 0 OR t.TAcctID = d.TAcctID)), 0),
+         lp.PostingDate, -lp.Amount, u.LotNumber, u.UnitNumber, u.Address1, c.DivisionID
+  FROM Delinquencies d JOIN Clients c ON c.ClientID = d.ClientID
+  LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = d.UnitAccountID LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  LEFT JOIN DelinquencyProcesses p ON p.ProcessID = d.ProcessID LEFT JOIN DelinquencyStages s ON s.StageID = d.StageID
+  LEFT JOIN ManualProcessReasons r ON r.ID = d.ManualReasonID
+  LEFT JOIN LATERAL (SELECT t.PostingDate, t.Amount FROM ARTransactions t WHERE t.UnitAccountID = d.UnitAccountID AND t.Amount < 0
+                     AND NOT COALESCE(t.IsDeleted, false) AND NOT COALESCE(t.Reversed, false) ORDER BY t.PostingDate DESC, t.ARTransactionID DESC LIMIT 1) lp ON true;
+$$;
+
+-- frmDelinquency / frmDelinquencyViewer: one delinquency (Delinquency.Delinquency(row)).
+CREATE OR REPLACE FUNCTION LoadDelinquency(p_delinquencyid integer, p_clientid integer)
+RETURNS TABLE (DelinquencyID integer, ClientID integer, GroupID integer, UnitID integer, UnitAccountID integer, ProcessID integer, ProcessName varchar,
+               StageID integer, TAcctID integer, DelinquencyDate timestamp, AsOfDate timestamp, NextActionDate timestamp, Closed integer, VendorID integer,
+               ManualProcessOnly boolean, ManualReasonID integer, ManualProcessReason integer, IsDeleted boolean)
+LANGUAGE sql AS $$
+  SELECT r.DelinquencyID, r.ClientID, r.GroupID, r.UnitID, r.UnitAccountID, r.ProcessID, r.ProcessName, r.StageID, r.TAcctID, r.DelinquencyDate, r.AsOfDate,
+         r.NextActionDate, r.Closed, r.VendorID, r.ManualProcessOnly, r.ManualReasonID, r.ManualReasonID, r.IsDeleted
+  FROM payments_delinquency_rows() r WHERE r.DelinquencyID = p_delinquencyid;
+$$;
+
+-- Delinquency.Save: inserts (DelinquencyID 0) or updates a delinquency; output NewID.
+CREATE OR REPLACE FUNCTION SaveDelinquency(p_delinquencyid integer, p_clientid integer, p_groupid integer, p_unitid integer, p_unitaccountid integer,
+  p_artransactionid integer, p_processid integer, p_delinquencydate timestamp, p_description text, p_feeamount numeric, p_manualprocessonly boolean,
+  p_manualprocessreason integer, p_vendorid integer, p_closed integer, p_asofdate timestamp, p_batchid integer, p_isdeleted integer, p_userid integer)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE id integer := p_delinquencyid;
+BEGIN
+  IF COALESCE(id, 0) = 0 THEN
+    INSERT INTO Delinquencies (ClientID, GroupID, UnitID, UnitAccountID, ProcessID, StageID, TAcctID, DelinquencyDate, Description, FeeAmount, ManualProcessOnly,
+                               ManualReasonID, VendorID, Closed, AsOfDate, BatchID, IsDeleted, CreatedBy)
+    VALUES (p_clientid, p_groupid, p_unitid, p_unitaccountid, p_processid,
+            (SELECT s.StageID FROM DelinquencyStages s WHERE s.ProcessID = p_processid AND NOT COALESCE(s.IsDeleted, false) ORDER BY s.DisplayOrder, s.StageID LIMIT 1),
+            (SELECT t.TAcctID FROM ARTransactions t WHERE t.ARTransactionID = p_artransactionid),
+            p_delinquencydate, p_description, p_feeamount, COALESCE(p_manualprocessonly, false), NULLIF(p_manualprocessreason, 0), NULLIF(p_vendorid, 0),
+            COALESCE(p_closed, 0), p_asofdate, NULLIF(p_batchid, 0), COALESCE(p_isdeleted, 0) <> 0, p_userid)
+    RETURNING DelinquencyID INTO id;
+    UPDATE ARTransactions SET DelinquencyID = id WHERE ARTransactionID = p_artransactionid AND COALESCE(p_artransactionid, 0) <> 0;
+  ELSE
+    UPDATE Delinquencies SET ClientID = p_clientid, GroupID = p_groupid, UnitID = p_unitid, UnitAccountID = p_unitaccountid, ProcessID = p_processid,
+           DelinquencyDate = p_delinquencydate, Description = p_description, FeeAmount = p_feeamount, ManualProcessOnly = COALESCE(p_manualprocessonly, false),
+           ManualReasonID = NULLIF(p_manualprocessreason, 0), VendorID = NULLIF(p_vendorid, 0), Closed = COALESCE(p_closed, 0),
+           DateClosed = CASE WHEN COALESCE(p_closed, 0) <> 0 THEN COALESCE(DateClosed, LOCALTIMESTAMP) END,
+           AsOfDate = p_asofdate, IsDeleted = COALESCE(p_isdeleted, 0) <> 0, LastModified = LOCALTIMESTAMP, ModifiedBy = p_userid
+    WHERE DelinquencyID = id;
+  END IF;
+  RETURN QUERY SELECT id;
+END $$;
+
+-- frmDelinquencyViewer: the delinquencies the viewer's filters select (a homeowner account, a
+-- group, a client or a division; open and/or closed; a process, stages, a vendor, dates).
+CREATE OR REPLACE FUNCTION LoadDelinquencies(p_unitaccountid integer, p_groupid integer, p_clientid integer, p_divisionid integer, p_statusopen boolean,
+  p_statusclosed boolean, p_processid integer, p_stageids varchar, p_vendorid integer, p_usedates boolean, p_datestart timestamp, p_dateend timestamp,
+  p_userid integer, p_showinactiveclients boolean)
+RETURNS TABLE (DelinquencyID integer, ClientID integer, "Client" varchar, GroupID integer, UnitID integer, UnitAccountID integer, "Account Number" varchar,
+               "Owner" varchar, "Address" varchar, ProcessID integer, "Process" varchar, StageID integer, "Stage" varchar, tacctid integer,
+               "Delinquency Date" timestamp, "Next Action Date" timestamp, "Closed" boolean, VendorID integer, ManualReasonID integer, IsDeleted boolean,
+               "Current Balance" numeric(19,4), "Last Payment Date" timestamp, "Last Payment Amount" numeric(19,4),
+               LotNumberSort integer, UnitNumberSort varchar, AddressSort varchar)
+LANGUAGE sql AS $$
+  SELECT r.DelinquencyID, r.ClientID, r.ClientName, r.GroupID, r.UnitID, r.UnitAccountID, r.AccountNumber, r.Owner, r.Address, r.ProcessID, r.ProcessName,
+         r.StageID, r.StageName, r.TAcctID, r.DelinquencyDate, r.NextActionDate, r.Closed <> 0, r.VendorID, r.ManualReasonID, r.IsDeleted,
+         r.CurrentBal, r.LastPaymentDate, r.LastPaymentAmount, r.LotNumberSort, r.UnitNumberSort, r.AddressSort
+  FROM payments_delinquency_rows() r
+  WHERE NOT r.IsDeleted
+    AND (COALESCE(p_unitaccountid, 0) = 0 OR r.UnitAccountID = p_unitaccountid)
+    AND (COALESCE(p_groupid, 0) = 0 OR r.GroupID = p_groupid)
+    AND (COALESCE(p_clientid, 0) = 0 OR r.ClientID = p_clientid)
+    AND (COALESCE(p_divisionid, 0) = 0 OR r.DivisionID = p_divisionid)
+    AND ((COALESCE(p_statusopen, false) AND r.Closed = 0) OR (COALESCE(p_statusclosed, false) AND r.Closed <> 0))
+    AND (COALESCE(p_processid, 0) = 0 OR r.ProcessID = p_processid)
+    AND (COALESCE(p_stageids, '') = '' OR r.StageID::text = ANY (string_to_array(replace(p_stageids, ' ', ''), ',')))
+    AND (COALESCE(p_vendorid, 0) = 0 OR r.VendorID = p_vendorid)
+    AND (NOT COALESCE(p_usedates, false) OR r.DelinquencyDate BETWEEN p_datestart AND p_dateend)
+  ORDER BY r.ClientName, r.AccountNumber, r.DelinquencyDate;
+$$;
+
+-- frmDelinquencyViewer: one row again after a change (same columns as LoadDelinquencies).
+CREATE OR REPLACE FUNCTION ReLoadDelinquency(p_delinquencyid integer)
+RETURNS TABLE (DelinquencyID integer, ClientID integer, "Client" varchar, GroupID integer, UnitID integer, UnitAccountID integer, "Account Number" varchar,
+               "Owner" varchar, "Address" varchar, ProcessID integer, "Process" varchar, StageID integer, "Stage" varchar, tacctid integer,
+               "Delinquency Date" timestamp, "Next Action Date" timestamp, "Closed" boolean, VendorID integer, ManualReasonID integer, IsDeleted boolean,
+               "Current Balance" numeric(19,4), "Last Payment Date" timestamp, "Last Payment Amount" numeric(19,4),
+               LotNumberSort integer, UnitNumberSort varchar, AddressSort varchar)
+LANGUAGE sql AS $$
+  SELECT * FROM LoadDelinquencies(NULL, NULL, (SELECT d.ClientID FROM Delinquencies d WHERE d.DelinquencyID = p_delinquencyid), NULL, true, true,
+                                  NULL, NULL, NULL, false, NULL, NULL, NULL, true) l
+  WHERE l.DelinquencyID = p_delinquencyid;
+$$;
+
+-- frmDelinquencyViewer: a homeowner account's summary row of a process (its latest delinquency).
+CREATE OR REPLACE FUNCTION ReLoadDelinquencySummary(p_unitaccountid integer, p_processid integer)
+RETURNS TABLE (DelinquencyID integer, ClientID integer, "Client" varchar, GroupID integer, UnitID integer, UnitAccountID integer, "Account Number" varchar,
+               "Owner" varchar, "Address" varchar, ProcessID integer, "Process" varchar, StageID integer, "Stage" varchar, tacctid integer,
+               "Delinquency Date" timestamp, "Next Action Date" timestamp, "Closed" boolean, VendorID integer, ManualReasonID integer, IsDeleted boolean,
+               "Current Balance" numeric(19,4), "Last Payment Date" timestamp, "Last Payment Amount" numeric(19,4),
+               LotNumberSort integer, UnitNumberSort varchar, AddressSort varchar)
+LANGUAGE sql AS $$
+  SELECT * FROM LoadDelinquencies(p_unitaccountid, NULL, NULL, NULL, true, true, p_processid, NULL, NULL, false, NULL, NULL, NULL, true) l
+  ORDER BY l."Delinquency Date" DESC, l.DelinquencyID DESC LIMIT 1;
+$$;
+
+-- frmDelinquencyList: the delinquencies of a homeowner account to pick from.
+CREATE OR REPLACE FUNCTION LoadDelinquenciesUnitAccount(p_unitid integer, p_unitaccountid integer)
+RETURNS TABLE (DelinquencyID integer, ProcessName varchar, StageName varchar, DelinquencyDate timestamp, Closed integer, UnitAccountID integer, ClientID integer)
+LANGUAGE sql AS $$
+  SELECT r.DelinquencyID, r.ProcessName, r.StageName, r.DelinquencyDate, r.Closed, r.UnitAccountID, r.ClientID FROM payments_delinquency_rows() r
+  WHERE r.UnitAccountID = p_unitaccountid AND NOT r.IsDeleted ORDER BY r.DelinquencyDate DESC;
+$$;
+
+-- Delinquency.Actions: the actions taken on a delinquency (DelinquencyAction(row)).
+CREATE OR REPLACE FUNCTION LoadDelinquencyActions(p_delinquencyid integer)
+RETURNS SETOF DelinquencyActions LANGUAGE sql AS $$
+  SELECT * FROM DelinquencyActions WHERE DelinquencyID = p_delinquencyid AND NOT COALESCE(IsDeleted, false) ORDER BY ActionDate, DelinquencyActionID;
+$$;
+
+-- Delinquency.Charges / frmDelinquency: the charges of a delinquency with what is still owed.
+CREATE OR REPLACE FUNCTION GetDelinquencyItemCharges(p_delinquencyid integer)
+RETURNS TABLE (ARTransactionID integer, PostingDate timestamp, PostingCode varchar, Description varchar, Amount numeric(19,4), Balance numeric(19,4),
+               Selected boolean, CostCenterID integer, TAcctID integer)
+LANGUAGE sql AS $$
+  SELECT o.ARTransactionID, o.PostingDate, pc.PostingCode, o.Description, o.Amount, o.OpenAmount, true, o.CostCenterID, o.TAcctID
+  FROM payments_open_items() o LEFT JOIN PostingCodes pc ON pc.PostingCodeID = o.PostingCodeID
+  JOIN ARTransactions t ON t.ARTransactionID = o.ARTransactionID
+  WHERE t.DelinquencyID = p_delinquencyid ORDER BY o.PostingDate, o.ARTransactionID;
+$$;
+
+-- ExistingDelinquencyUnitItem: the AR transactions of an existing delinquency.
+CREATE OR REPLACE FUNCTION LoadARTransactionsForExistingDelinquency(p_delinquencyid integer)
+RETURNS TABLE (ARTransactionID integer, PostingDate timestamp, PostingCodeID integer, Description varchar, Amount numeric(19,4), CostCenterID integer, TAcctID integer)
+LANGUAGE sql AS $$
+  SELECT t.ARTransactionID, t.PostingDate, t.PostingCodeID, t.Description, t.Amount, t.CCID, t.TAcctID FROM ARTransactions t
+  WHERE t.DelinquencyID = p_delinquencyid AND NOT COALESCE(t.IsDeleted, false) ORDER BY t.PostingDate, t.ARTransactionID;
+$$;
+
+-- Delinquency summaries (FrmGroupedDelinquency): charges of the delinquencies a where-clause on
+-- d (Delinquencies) and t (ARTransactions) names, built by the form from delinquency IDs.
+CREATE OR REPLACE FUNCTION LoadDelinquencySummaryChargesMultiple(p_where text)
+RETURNS TABLE ("Posting Date" timestamp, "Posting Code" varchar, "Description" varchar, "Amount" numeric(19,4), "Balance" numeric(19,4), ARTransactionID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  RETURN QUERY EXECUTE 'SELECT t.PostingDate, pc.PostingCode, t.Description, t.Amount, o.OpenAmount, t.ARTransactionID
+     FROM ARTransactions t JOIN Delinquencies d ON d.DelinquencyID = t.DelinquencyID JOIN payments_open_items() o ON o.ARTransactionID = t.ARTransactionID
+     LEFT JOIN PostingCodes pc ON pc.PostingCodeID = t.PostingCodeID WHERE ' || COALESCE(NULLIF(p_where, ''), 'true') || ' ORDER BY t.PostingDate, t.ARTransactionID';
+END $$;
+
+CREATE OR REPLACE FUNCTION LoadDelinquencySummaryNotes(p_where text)
+RETURNS TABLE (NoteID integer, "Note" text, "Date" timestamp, DelinquencyID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  RETURN QUERY EXECUTE 'SELECT a.DelinquencyActionID, a.Action, a.ActionDate, d.DelinquencyID FROM DelinquencyActions a
+     JOIN Delinquencies d ON d.DelinquencyID = a.DelinquencyID WHERE NOT COALESCE(a.IsDeleted, false) AND (' || COALESCE(NULLIF(p_where, ''), 'true') || ') ORDER BY a.ActionDate';
+END $$;
+
+CREATE OR REPLACE FUNCTION LoadDelinquencySummaryDocuments(p_delinquencies text)
+RETURNS TABLE (PDocID integer, "Document" varchar, "Date" timestamp, DelinquencyID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  RETURN QUERY EXECUTE 'SELECT a.DelinquencyActionID, COALESCE(a.Action, '''')::varchar, a.ActionDate, d.DelinquencyID FROM DelinquencyActions a
+     JOIN Delinquencies d ON d.DelinquencyID = a.DelinquencyID WHERE a.TemplateID IS NOT NULL AND NOT COALESCE(a.IsDeleted, false) AND d.DelinquencyID IN '
+     || COALESCE(NULLIF(p_delinquencies, ''), '(NULL)') || ' ORDER BY a.ActionDate';
+END $$;
+
+-- Delinquency processes and stages.
+CREATE OR REPLACE FUNCTION LoadAllClientDelinquencyProcessess()
+RETURNS SETOF DelinquencyProcesses LANGUAGE sql AS $$
+  SELECT * FROM DelinquencyProcesses WHERE NOT IsDeleted ORDER BY ProcessOrder, ProcessName;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadClientDelinquencyProcessess(p_clientid integer)
+RETURNS TABLE (ProcessID integer, ProcessName varchar, ProcessType integer, ProcessOrder integer, SingleStepProcess boolean, CombineFees boolean,
+               GroupTransactions boolean, DaysToStartProcess integer, MinimumBalance numeric(19,4), MaximumBalance numeric(19,4), ClientID integer, Excluded boolean)
+LANGUAGE sql AS $$
+  SELECT p.ProcessID, p.ProcessName, p.ProcessType, p.ProcessOrder, p.SingleStepProcess, p.CombineFees, p.GroupTransactions, p.DaysToStartProcess,
+         p.MinimumBalance, p.MaximumBalance, p_clientid, false
+  FROM DelinquencyProcesses p
+  WHERE NOT p.IsDeleted AND EXISTS (SELECT 1 FROM LinkClientPCtoDelinquencyProcess l WHERE l.DelinquencyProcessID = p.ProcessID AND l.ClientID = p_clientid)
+  ORDER BY p.ProcessOrder, p.ProcessName;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadAllDelinquencyStages()
+RETURNS SETOF DelinquencyStages LANGUAGE sql AS $$
+  SELECT * FROM DelinquencyStages WHERE NOT COALESCE(IsDeleted, false) ORDER BY ProcessID, DisplayOrder, StageID;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadDelinquencyStage(p_stageid integer)
+RETURNS SETOF DelinquencyStages LANGUAGE sql AS $$
+  SELECT * FROM DelinquencyStages WHERE StageID = p_stageid;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadAllClientDelinquencyOverrides()
+RETURNS SETOF DelinquencyOverrides LANGUAGE sql AS $$
+  SELECT * FROM DelinquencyOverrides WHERE NOT COALESCE(IsDeleted, false) ORDER BY ClientID, ProcessID, StageID;
+$$;
+
+-- frmConfigDelinquencyStageOrder: a stage's place in its process.
+CREATE OR REPLACE FUNCTION UpdateStageDisplayOrder(p_stageid integer, p_displayorder integer, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE DelinquencyStages SET DisplayOrder = p_displayorder, LastModified = LOCALTIMESTAMP, ModifiedBy = p_userid WHERE StageID = p_stageid;
+$$;
+
+-- frmManualDelinquencyOptions: whether a stage is handled by hand for a client (its override first).
+CREATE OR REPLACE FUNCTION LoadDelinquencyStageManualStatus(p_stageid integer, p_clientid integer)
+RETURNS TABLE (ManualStage integer) LANGUAGE sql AS $$
+  SELECT CASE WHEN COALESCE((SELECT o.ManualStage FROM DelinquencyOverrides o WHERE o.StageID = p_stageid AND o.ClientID = p_clientid AND NOT COALESCE(o.IsDeleted, false) LIMIT 1),
+                            (SELECT s.ManualStage FROM DelinquencyStages s WHERE s.StageID = p_stageid), false) THEN 1 ELSE 0 END;
+$$;
+
+-- frmConfigDelinquencyStageOverride: a client's fee overrides of a stage.
+CREATE OR REPLACE FUNCTION LoadDelinquencyStageFeeOverrides(p_stageid integer, p_clientid integer)
+RETURNS TABLE (OverrideID integer, ClientID integer, FeeID integer, FeeTypeID integer, FeeTypeName varchar, ProcessID integer, StageID integer, Description varchar,
+               Amount numeric(19,4), OriginalAmount numeric(19,4), Percentage numeric(19,4), PercentageAmount numeric(19,4), Included boolean)
+LANGUAGE sql AS $$
+  SELECT o.OverrideID, o.ClientID, o.FeeID, o.FeeTypeID, ft.FeeTypeName, o.ProcessID, o.StageID, o.Description, o.Amount, o.Amount, o.Percentage, o.Amount, o.Included
+  FROM DelinquencyStageFeeOverrides o LEFT JOIN DelinquencyFeeTypes ft ON ft.FeeTypeID = o.FeeTypeID
+  WHERE o.StageID = p_stageid AND o.ClientID = p_clientid AND NOT o.IsDeleted ORDER BY o.OverrideID;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadAllDelinquencyStageFeeOverrides()
+RETURNS TABLE (OverrideID integer, ClientID integer, FeeID integer, FeeTypeID integer, FeeTypeName varchar, ProcessID integer, StageID integer, Description varchar,
+               Amount numeric(19,4), OriginalAmount numeric(19,4), Percentage numeric(19,4), PercentageAmount numeric(19,4), Included boolean)
+LANGUAGE sql AS $$
+  SELECT o.OverrideID, o.ClientID, o.FeeID, o.FeeTypeID, ft.FeeTypeName, o.ProcessID, o.StageID, o.Description, o.Amount, o.Amount, o.Percentage, o.Amount, o.Included
+  FROM DelinquencyStageFeeOverrides o LEFT JOIN DelinquencyFeeTypes ft ON ft.FeeTypeID = o.FeeTypeID
+  WHERE NOT o.IsDeleted ORDER BY o.ClientID, o.StageID, o.OverrideID;
+$$;
+
+-- Fee types, all and as a client posts them.
+CREATE OR REPLACE FUNCTION LoadDelinquencyFeeTypes()
+RETURNS TABLE (FeeTypeID integer, FeeTypeName varchar) LANGUAGE sql AS $$
+  SELECT f.FeeTypeID, f.FeeTypeName FROM DelinquencyFeeTypes f WHERE NOT f.IsDeleted ORDER BY f.FeeTypeName;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadDelinquencyClientFeeTypeSettings(p_clientid integer)
+RETURNS TABLE (FeeTypeID integer, FeeTypeName varchar, PostingCodeID integer, PostingCode varchar, ClientID integer)
+LANGUAGE sql AS $$
+  SELECT f.FeeTypeID, f.FeeTypeName, l.PostingCodeID, pc.PostingCode, l.ClientID
+  FROM DelinquencyFeeTypes f JOIN LinkClientPCtoDelinquencyFeeType l ON l.FeeTypeID = f.FeeTypeID AND l.ClientID = p_clientid
+  LEFT JOIN PostingCodes pc ON pc.PostingCodeID = l.PostingCodeID
+  WHERE NOT f.IsDeleted ORDER BY f.FeeTypeName;
+$$;
+
+-- frmConfigDelinquency: a client's processes with their charge posting codes.
+CREATE OR REPLACE FUNCTION LoadDelinquencyClientSettings(p_clientid integer)
+RETURNS TABLE (DelinquencyProcessID integer, ProcessName varchar, ClientID integer, PostingCodeID integer, PostingCode varchar)
+LANGUAGE sql AS $$
+  SELECT l.DelinquencyProcessID, p.ProcessName, l.ClientID, l.PostingCodeID, pc.PostingCode
+  FROM LinkClientPCtoDelinquencyProcess l LEFT JOIN DelinquencyProcesses p ON p.ProcessID = l.DelinquencyProcessID
+  LEFT JOIN PostingCodes pc ON pc.PostingCodeID = l.PostingCodeID
+  WHERE l.ClientID = p_clientid ORDER BY p.ProcessName, pc.PostingCode;
+$$;
+
+-- DelinquencyProcessing: every client's process links (the caller also reads a second set, the
+-- fee-type links, which the stand-in's one result set cannot carry; see LoadDelinquencyClientFeeTypeSettings).
+CREATE OR REPLACE FUNCTION LoadClientDelinquencySettings()
+RETURNS TABLE (DelinquencyProcessID integer, ClientID integer, PostingCodeID integer)
+LANGUAGE sql AS $$
+  SELECT l.DelinquencyProcessID, l.ClientID, l.PostingCodeID FROM LinkClientPCtoDelinquencyProcess l ORDER BY l.ClientID, l.DelinquencyProcessID;
+$$;
+
+-- frmDelinquencyClientSelect: the clients the user may run delinquency for, with how many
+-- processes and fee types each has configured.
+CREATE OR REPLACE FUNCTION LoadDelinquencyClients(p_userid integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, DPCount integer, DFTCount integer)
+LANGUAGE sql AS $$
+  SELECT c.ClientID, c.ClientName,
+         (SELECT count(DISTINCT l.DelinquencyProcessID) FROM LinkClientPCtoDelinquencyProcess l WHERE l.ClientID = c.ClientID)::integer,
+         (SELECT count(DISTINCT l.FeeTypeID) FROM LinkClientPCtoDelinquencyFeeType l WHERE l.ClientID = c.ClientID)::integer
+  FROM Clients c WHERE NOT c.IsDeleted AND NOT c.InActive ORDER BY c.ClientName;
+$$;
+
+-- frmDelinquencyFilter: vendors (collection firms) named on delinquencies.
+CREATE OR REPLACE FUNCTION LoadDelinquencyVendors()
+RETURNS TABLE (VendorID integer, VendorName varchar) LANGUAGE sql AS $$
+  SELECT v.VendorID, v.VendorName FROM Vendors v WHERE v.VendorID IN (SELECT d.VendorID FROM Delinquencies d WHERE d.VendorID IS NOT NULL) ORDER BY v.VendorName;
+$$;
+
+-- frmDelinquencyClientSelect: delinquency runs saved before (DelinquencyPosts).
+CREATE OR REPLACE FUNCTION LoadDelinquencyPastPostings()
+RETURNS TABLE (PostID integer, DateCreated timestamp, UsersName varchar) LANGUAGE sql AS $$
+  SELECT p.PostID, p.DateCreated, (COALESCE(e.FirstName || ' ', '') || COALESCE(e.LastName, ''))::varchar
+  FROM DelinquencyPosts p LEFT JOIN Employees e ON e.EmployeeID = p.CreatedBy ORDER BY p.DateCreated DESC;
+$$;
+
+-- Delinquency process runs: the open delinquencies of a client with account details.
+CREATE OR REPLACE FUNCTION LoadDelinquencyOpenProcessesByClient(p_clientid integer)
+RETURNS TABLE (DelinquencyID integer, ClientID integer, GroupID integer, UnitID integer, UnitAccountID integer, AccountNumber varchar, ProcessID integer, StageID integer,
+               TAcctID integer, DelinquencyDate timestamp, NextActionDate timestamp, ManualProcessOnly boolean, IsCurrent boolean, Address varchar, LastName varchar,
+               LotNumber varchar, DelinquentAmount numeric(19,4), VendorID integer)
+LANGUAGE sql AS $$
+  SELECT r.DelinquencyID, r.ClientID, r.GroupID, r.UnitID, r.UnitAccountID, r.AccountNumber, r.ProcessID, r.StageID, r.TAcctID, r.DelinquencyDate, r.NextActionDate,
+         r.ManualProcessOnly, r.IsCurrent, r.Address,
+         (SELECT ct.LastName FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID WHERE l.UnitAccountID = r.UnitAccountID ORDER BY ct.ContactID LIMIT 1),
+         r.LotNumberSort::varchar, r.CurrentBal, r.VendorID
+  FROM payments_delinquency_rows() r WHERE r.ClientID = p_clientid AND r.Closed = 0 AND NOT r.IsDeleted ORDER BY r.AccountNumber, r.ProcessID;
+$$;
+
+-- 070 ARAutomation: open delinquencies of a client with what is still owed on them and whether
+-- their stage closes itself.
+CREATE OR REPLACE FUNCTION LoadDelinquencyProcessesToCloseByClient(p_clientid integer)
+RETURNS TABLE (DelinquencyID integer, UnitAccountID integer, ProcessID integer, StageID integer, DelinquentAmount numeric(19,4), AutoClose boolean)
+LANGUAGE sql AS $$
+  SELECT r.DelinquencyID, r.UnitAccountID, r.ProcessID, r.StageID, GREATEST(r.CurrentBal, 0), COALESCE(s.AutoClose, false)
+  FROM payments_delinquency_rows() r LEFT JOIN DelinquencyStages s ON s.StageID = r.StageID
+  WHERE r.ClientID = p_clientid AND r.Closed = 0 AND NOT r.IsDeleted;
+$$;
+
+-- 070 ARAutomation: each homeowner account's delinquency stage code and accounting hold.
+CREATE OR REPLACE FUNCTION GetAllClientDelinquencyStatuses()
+RETURNS TABLE (UnitAccountID integer, ClientID integer, StageCode varchar, AccountingHold boolean)
+LANGUAGE sql AS $$
+  SELECT DISTINCT ON (r.UnitAccountID) r.UnitAccountID, r.ClientID, r.StageCode, COALESCE(s.StatementHold, false)
+  FROM payments_delinquency_rows() r LEFT JOIN DelinquencyStages s ON s.StageID = r.StageID
+  WHERE r.Closed = 0 AND NOT r.IsDeleted ORDER BY r.UnitAccountID, s.DisplayOrder DESC;
+$$;
+
+-- DelinquencyProcessing (super advance): the furthest stage reached by the open delinquencies of an account on a transaction account.
+CREATE OR REPLACE FUNCTION GetCurrentMostAdvancedDelStageID(p_unitaccountid integer, p_tacctid integer)
+RETURNS TABLE (StageID integer) LANGUAGE sql AS $$
+  SELECT COALESCE((SELECT d.StageID FROM Delinquencies d JOIN DelinquencyStages s ON s.StageID = d.StageID
+                   WHERE d.UnitAccountID = p_unitaccountid AND (COALESCE(p_tacctid, 0) = 0 OR d.TAcctID = p_tacctid) AND COALESCE(d.Closed, 0) = 0 AND NOT COALESCE(d.IsDeleted, false)
+                   ORDER BY s.DisplayOrder DESC LIMIT 1), 0);
+$$;
+
+-- DelinquencyProcessing (super advance): a delinquency moved to the given stage on the statement date.
+CREATE OR REPLACE FUNCTION SuperAdvanceDelinquency(p_stageid integer, p_delinquencyid integer, p_date timestamp, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE Delinquencies SET StageID = p_stageid, AsOfDate = p_date, LastModified = LOCALTIMESTAMP, ModifiedBy = p_userid
+  WHERE DelinquencyID = p_delinquencyid AND p_stageid > 0;
+  INSERT INTO DelinquencyActions (DelinquencyID, StageID, Action, ActionDate)
+  SELECT p_delinquencyid, p_stageid, 'Advanced to stage ' || COALESCE(s.StageName, ''), COALESCE(p_date, LOCALTIMESTAMP) FROM DelinquencyStages s WHERE s.StageID = p_stageid;
+$$;
+
+-- DelinquencyProcessing: single-step delinquencies are closed once their step ran.
+CREATE OR REPLACE FUNCTION CleanUpSingleStepDelinquencies()
+RETURNS void LANGUAGE sql AS $$
+  UPDATE Delinquencies d SET Closed = 1, DateClosed = LOCALTIMESTAMP
+  FROM DelinquencyProcesses p WHERE p.ProcessID = d.ProcessID AND p.SingleStepProcess AND COALESCE(d.Closed, 0) = 0
+    AND EXISTS (SELECT 1 FROM DelinquencyActions a WHERE a.DelinquencyID = d.DelinquencyID AND NOT COALESCE(a.IsDeleted, false));
+$$;
+
+-- frmDelinquency: after a save, web access of the homeowner account follows its open stages.
+CREATE OR REPLACE FUNCTION SetDelinquencyWebAccessByUnitAccount(p_unitaccountid integer, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE UnitAccounts SET WebAccessDisabled = EXISTS (
+    SELECT 1 FROM Delinquencies d JOIN DelinquencyStages s ON s.StageID = d.StageID
+    WHERE d.UnitAccountID = p_unitaccountid AND COALESCE(d.Closed, 0) = 0 AND NOT COALESCE(d.IsDeleted, false) AND COALESCE(s.DoNotAllowWebLogin, false))
+  WHERE UnitAccountID = p_unitaccountid;
+$$;
+
+-- Letters: everyone on a homeowner account a delinquency letter goes to, at the account's address.
+CREATE OR REPLACE FUNCTION GetAllDelinquencyLetterRecipients(p_unitaccountid integer)
+RETURNS TABLE (ContactID integer, UnitAccountID integer, FirstName varchar, LastName varchar, DisplayName varchar, MailingAddress1 varchar, MailingAddress2 varchar,
+               MailingUnitNumber varchar, MailingCity varchar, MailingState varchar, MailingZip varchar, DeliveryMethod integer)
+LANGUAGE sql AS $$
+  SELECT c.ContactID, l.UnitAccountID, c.FirstName, c.LastName, (COALESCE(c.FirstName || ' ', '') || COALESCE(c.LastName, ''))::varchar,
+         u.Address1, u.Address2, u.UnitNumber, u.City, u.State, u.ZipCode, 0
+  FROM LinkContactToUnitAccount l JOIN Contacts c ON c.ContactID = l.ContactID
+  JOIN UnitAccounts ua ON ua.UnitAccountID = l.UnitAccountID LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  WHERE l.UnitAccountID = p_unitaccountid AND NOT c.IsDeleted ORDER BY c.ContactID;
+$$;
+
+-- Open charges for late fees and delinquency: by client with a posting-code filter (the form
+-- builds it on t, ARTransactions), by client, by homeowner account.
+CREATE OR REPLACE FUNCTION payments_open_charges(p_clientid integer, p_unitaccountid integer, p_from timestamp, p_to timestamp)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, UnitID integer, GroupID integer, AccountNumber varchar, TAcctID integer, TacctName varchar,
+               PostingCodeID integer, PostingCode varchar, CostCenterID integer, PostingDate timestamp, Description varchar, Amount numeric(19,4), Balance numeric(19,4),
+               IsCurrent boolean, DelinquencyID integer, IsInterest boolean)
+LANGUAGE sql AS $$
+  SELECT o.ARTransactionID, o.ClientID, o.UnitAccountID, ua.UnitID, ua.GroupID, ua.AccountNumber, o.TAcctID, ta.TAcctName, o.PostingCodeID, pc.PostingCode,
+         o.CostCenterID, o.PostingDate, o.Description, o.Amount, o.OpenAmount, o.IsCurrent, t.DelinquencyID, o.IsInterest
+  FROM payments_open_items() o JOIN ARTransactions t ON t.ARTransactionID = o.ARTransactionID
+  LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = o.UnitAccountID LEFT JOIN TransactionAccounts ta ON ta.TAcctID = o.TAcctID
+  LEFT JOIN PostingCodes pc ON pc.PostingCodeID = o.PostingCodeID
+  WHERE o.Amount > 0 AND o.OpenAmount > 0 AND (p_clientid IS NULL OR o.ClientID = p_clientid) AND (p_unitaccountid IS NULL OR o.UnitAccountID = p_unitaccountid)
+    AND o.PostingDate >= COALESCE(p_from, '-infinity') AND o.PostingDate <= COALESCE(p_to, 'infinity')
+  ORDER BY ua.AccountNumber, o.PostingDate, o.ARTransactionID;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadOpenDelinquencyChargesByClientAndPC(p_clientid integer, p_from timestamp, p_to timestamp, p_pcfilter text)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, UnitID integer, GroupID integer, AccountNumber varchar, TAcctID integer, TacctName varchar,
+               PostingCodeID integer, PostingCode varchar, CostCenterID integer, PostingDate timestamp, Description varchar, Amount numeric(19,4), Balance numeric(19,4),
+               IsCurrent boolean, DelinquencyID integer, IsInterest boolean)
+LANGUAGE plpgsql AS $$
+BEGIN
+  RETURN QUERY EXECUTE 'SELECT t.* FROM payments_open_charges($1, NULL, $2, $3) t WHERE ' || COALESCE(NULLIF(trim(p_pcfilter), ''), 'true') || CASE WHEN p_pcfilter LIKE '%(%' AND p_pcfilter NOT LIKE '%)%' THEN ')' ELSE '' END
+    USING p_clientid, p_from, p_to;
+END $$;
+
+CREATE OR REPLACE FUNCTION LoadOpenDelinquencyChargesByClientShort(p_clientid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, UnitID integer, GroupID integer, AccountNumber varchar, TAcctID integer, TacctName varchar,
+               PostingCodeID integer, PostingCode varchar, CostCenterID integer, PostingDate timestamp, Description varchar, Amount numeric(19,4), Balance numeric(19,4),
+               IsCurrent boolean, DelinquencyID integer, IsInterest boolean)
+LANGUAGE sql AS $$ SELECT * FROM payments_open_charges(p_clientid, NULL, NULL, NULL) $$;
+
+CREATE OR REPLACE FUNCTION LoadOpenDelinquencyChargesByUnitAccount(p_unitaccountid integer, p_clientid integer, p_postingdate timestamp, p_enddate timestamp)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, UnitID integer, GroupID integer, AccountNumber varchar, TAcctID integer, TacctName varchar,
+               PostingCodeID integer, PostingCode varchar, CostCenterID integer, PostingDate timestamp, Description varchar, Amount numeric(19,4), Balance numeric(19,4),
+               IsCurrent boolean, DelinquencyID integer, IsInterest boolean)
+LANGUAGE sql AS $$ SELECT * FROM payments_open_charges(p_clientid, p_unitaccountid, p_postingdate, p_enddate) $$;
+
+-- Late fees: each homeowner account's balance up to a date by transaction account.
+CREATE OR REPLACE FUNCTION LoadOpenBalancesByClientToDate(p_clientid integer, p_todate timestamp)
+RETURNS TABLE (UnitAccountID integer, UnitID integer, GroupID integer, AccountNumber varchar, TAcctID integer, Balance numeric(19,4), IsCurrent boolean)
+LANGUAGE sql AS $$
+  SELECT t.UnitAccountID, ua.UnitID, ua.GroupID, ua.AccountNumber, t.TAcctID, sum(t.Amount), COALESCE(ua.IsCurrent, true)
+  FROM ARTransactions t JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID
+  WHERE t.ClientID = p_clientid AND t.PostingDate <= COALESCE(p_todate, 'infinity') AND NOT COALESCE(t.IsDeleted, false)
+  GROUP BY t.UnitAccountID, ua.UnitID, ua.GroupID, ua.AccountNumber, t.TAcctID, ua.IsCurrent
+  ORDER BY ua.AccountNumber, t.TAcctID;
+$$;
+
+-- Late fees: each homeowner account's last payment on a transaction account up to a date.
+CREATE OR REPLACE FUNCTION LoadLastPaymentDataByClientByTAcct(p_clientid integer, p_todate timestamp, p_tacctid integer)
+RETURNS TABLE (UnitAccountID integer, TAcctID integer, LastPaymentDate timestamp, LastPaymentAmount numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT DISTINCT ON (t.UnitAccountID) t.UnitAccountID, t.TAcctID, t.PostingDate, -t.Amount
+  FROM ARTransactions t WHERE t.ClientID = p_clientid AND t.TAcctID = p_tacctid AND t.Amount < 0 AND t.PostingDate <= COALESCE(p_todate, 'infinity')
+    AND NOT COALESCE(t.IsDeleted, false) AND NOT COALESCE(t.Reversed, false)
+  ORDER BY t.UnitAccountID, t.PostingDate DESC, t.ARTransactionID DESC;
+$$;
+
+-- Late-fee exceptions of a client's accounts, and of one account (ucLateFeeExceptions).
+CREATE OR REPLACE FUNCTION GetLateFeeExceptionsByClient(p_clientid integer)
+RETURNS TABLE (ExceptionID integer, UnitAccountID integer, StartDate timestamp, EndDate timestamp, LateFee boolean, Interest boolean, Delinquency boolean, Reason varchar)
+LANGUAGE sql AS $$
+  SELECT e.ExceptionID, e.UnitAccountID, e.StartDate, e.EndDate, e.LateFee, e.Interest, e.Delinquency, e.Reason
+  FROM LateFeeExceptions e JOIN UnitAccounts ua ON ua.UnitAccountID = e.UnitAccountID
+  WHERE ua.ClientID = p_clientid AND NOT e.IsDeleted ORDER BY e.UnitAccountID, e.StartDate;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadLateFeeExceptions(p_unitaccountid integer)
+RETURNS TABLE (ExceptionID integer, UnitAccountID integer, StartDate timestamp, EndDate timestamp, LateFee boolean, Interest boolean, Delinquency boolean, Reason varchar,
+               CreatedBy integer, DateCreated timestamp)
+LANGUAGE sql AS $$
+  SELECT e.ExceptionID, e.UnitAccountID, e.StartDate, e.EndDate, e.LateFee, e.Interest, e.Delinquency, e.Reason, e.CreatedBy, e.DateCreated
+  FROM LateFeeExceptions e WHERE e.UnitAccountID = p_unitaccountid AND NOT e.IsDeleted ORDER BY e.StartDate DESC;
+$$;
+
+-- frmCollectionPolicy: a client's collection policy text.
+CREATE OR REPLACE FUNCTION LoadClientCollectionPolicy(p_clientid integer)
+RETURNS TABLE (CollectionPolicy text) LANGUAGE sql AS $$
+  SELECT c.CollectionPolicy FROM Clients c WHERE c.ClientID = p_clientid;
+$$;
+
+CREATE OR REPLACE FUNCTION SaveClientCollectionPolicy(p_clientid integer, p_collectionpolicy text)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE Clients SET CollectionPolicy = p_collectionpolicy WHERE ClientID = p_clientid;
+$$;
+
+-- Manual process reasons: the ID of a reason text (added when new); and frmManualProcessReason's save.
+CREATE OR REPLACE FUNCTION GetManualReasonID(p_reason varchar, p_userid integer)
+RETURNS TABLE (MRID integer) LANGUAGE plpgsql AS $$
+DECLARE id integer;
+BEGIN
+  SELECT r.ID INTO id FROM ManualProcessReasons r WHERE r.ReasonText = p_reason AND NOT r.IsDeleted ORDER BY r.ID LIMIT 1;
+  IF id IS NULL THEN
+    INSERT INTO ManualProcessReasons (ReasonText, CreatedBy) VALUES (p_reason, p_userid) RETURNING ManualProcessReasons.ID INTO id;
+  END IF;
+  RETURN QUERY SELECT id;
+END $$;
+
+CREATE OR REPLACE FUNCTION SaveManualProcessReason(p_id integer, p_reasontext varchar, p_isdeleted boolean)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE id integer := p_id;
+BEGIN
+  IF COALESCE(id, 0) = 0 THEN
+    INSERT INTO ManualProcessReasons (ReasonText, IsDeleted) VALUES (p_reasontext, COALESCE(p_isdeleted, false)) RETURNING ManualProcessReasons.ID INTO id;
+  ELSE
+    UPDATE ManualProcessReasons SET ReasonText = p_reasontext, IsDeleted = COALESCE(p_isdeleted, false) WHERE ManualProcessReasons.ID = id;
+  END IF;
+  RETURN QUERY SELECT id;
+END $$;
+
+-- Delinquency letter batches (frmBatchReprint): batches since a date; their letters; saving both.
+CREATE OR REPLACE FUNCTION LoadDelinquencyPrintBatches(p_sincedate timestamp)
+RETURNS TABLE (BatchID integer, BatchDate timestamp, CreatedUser varchar, LetterCount integer)
+LANGUAGE sql AS $$
+  SELECT b.BatchID, b.BatchDate, (COALESCE(e.FirstName || ' ', '') || COALESCE(e.LastName, ''))::varchar,
+         (SELECT count(*) FROM DelinquencyPrintBatchItems i WHERE i.BatchID = b.BatchID)::integer
+  FROM DelinquencyPrintBatches b LEFT JOIN Employees e ON e.EmployeeID = b.CreatedBy
+  WHERE b.BatchDate >= COALESCE(p_sincedate, '-infinity') ORDER BY b.BatchDate DESC;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadDelinquencyPrintBatchItems(p_batchid integer)
+RETURNS TABLE (BatchID integer, DelinquencyID integer, DelinquencyActionID integer, TemplateID integer, Template varchar, ClientID integer, ClientName varchar,
+               GroupID integer, AccountNumber varchar, DisplayName varchar, AsOfDate timestamp, TAcctID integer, SendToAllAddresses boolean, OverrideMailMatrix boolean, MailingType integer)
+LANGUAGE sql AS $$
+  SELECT i.BatchID, i.DelinquencyID, i.DelinquencyActionID, i.TemplateID, NULL::varchar, i.ClientID, c.ClientName, i.GroupID, ua.AccountNumber,
+         payments_owner_name(d.UnitAccountID), i.AsOfDate, i.TAcctID, i.SendToAllAddresses, i.OverrideMailMatrix, i.MailingType
+  FROM DelinquencyPrintBatchItems i LEFT JOIN Clients c ON c.ClientID = i.ClientID
+  LEFT JOIN Delinquencies d ON d.DelinquencyID = i.DelinquencyID LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = d.UnitAccountID
+  WHERE i.BatchID = p_batchid ORDER BY c.ClientName, ua.AccountNumber;
+$$;
+
+CREATE OR REPLACE FUNCTION SaveDelinquencyPrintBatch(p_rundate timestamp, p_userid integer)
+RETURNS TABLE (BatchID integer) LANGUAGE sql AS $$
+  INSERT INTO DelinquencyPrintBatches (BatchDate, CreatedBy) VALUES (p_rundate, p_userid) RETURNING BatchID;
+$$;
+
+CREATE OR REPLACE FUNCTION SaveDelinquencyPrintBatchItem(p_batchid integer, p_delinquencyid integer, p_delinquencyactionid integer, p_templateid integer, p_clientid integer,
+  p_groupid integer, p_asofdate timestamp, p_tacctid integer, p_sendtoalladdresses boolean, p_overridemailmatrix boolean, p_mailingtype integer, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  INSERT INTO DelinquencyPrintBatchItems (BatchID, DelinquencyID, DelinquencyActionID, TemplateID, ClientID, GroupID, AsOfDate, TAcctID, SendToAllAddresses,
+                                          OverrideMailMatrix, MailingType, CreatedBy)
+  VALUES (p_batchid, p_delinquencyid, p_delinquencyactionid, p_templateid, p_clientid, p_groupid, p_asofdate, p_tacctid, COALESCE(p_sendtoalladdresses, false),
+          COALESCE(p_overridemailmatrix, false), p_mailingtype, p_userid);
+$$;
+
+-- 002 frmDelinquencyProcess: how many notification processes (of a name; violation 0 or delinquency 1) there are.
+CREATE OR REPLACE FUNCTION GetCountNotificationProcesses(p_name varchar, p_type integer)
+RETURNS TABLE (ProcessCount integer) LANGUAGE sql AS $$
+  SELECT CASE WHEN p_type = 1
+              THEN (SELECT count(*) FROM DelinquencyProcesses p WHERE NOT p.IsDeleted AND (COALESCE(p_name, '') = '' OR p.ProcessName = p_name))
+              ELSE (SELECT count(*) FROM NotificationProcesses n WHERE NOT COALESCE(n.IsDeleted, false) AND (COALESCE(p_name, '') = '' OR n.ProcessName = p_name)) END::integer;
+$$;

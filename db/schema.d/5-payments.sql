@@ -167,7 +167,10 @@ CREATE TABLE IF NOT EXISTS DelinquencyStageFeeOverrides (
   OverrideID serial PRIMARY KEY,
   ClientID integer,
   FeeID integer,
+  FeeTypeID integer,
+  ProcessID integer,
   StageID integer,
+  Description varchar(255),
   Amount numeric(19,4),
   Percentage numeric(19,4),
   Included boolean NOT NULL DEFAULT true,
@@ -235,5 +238,145 @@ CREATE TABLE IF NOT EXISTS Phones (
 CREATE TABLE IF NOT EXISTS EmailAddresses (
   EmailID serial PRIMARY KEY,
   Email varchar(255),
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+-- Positive pay files sent to a bank and the payments on each (PositivePayFileGeneration).
+CREATE TABLE IF NOT EXISTS PosPayFiles (
+  PosPayFileID serial PRIMARY KEY,
+  BankID integer,
+  RunDate timestamp,
+  StartDate timestamp,
+  CreatedBy integer,
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+CREATE TABLE IF NOT EXISTS PosPayItems (
+  PosPayItemID serial PRIMARY KEY,
+  PosPayFileID integer,
+  PaymentID integer
+);
+
+-- Layouts of positive pay files by output type, their columns and value replacements.
+CREATE TABLE IF NOT EXISTS PositivePayFileConfigs (
+  OutputType integer PRIMARY KEY,
+  IncludeHeaders boolean NOT NULL DEFAULT false,
+  DoubleQuoteAllValues boolean NOT NULL DEFAULT false,
+  VoidText varchar(50),
+  FileExtension varchar(10),
+  OutputFormat integer NOT NULL DEFAULT 0,
+  EndOfLineChars varchar(10)
+);
+
+CREATE TABLE IF NOT EXISTS PositivePayFileColumns (
+  ColumnID serial PRIMARY KEY,
+  OutputType integer,
+  Position integer,
+  ColumnName varchar(100),
+  DisplayName varchar(100),
+  ValueMaxLength integer NOT NULL DEFAULT 0,
+  PadCharacter varchar(1),
+  PadLeftRight integer,
+  FormatString varchar(50)
+);
+
+CREATE TABLE IF NOT EXISTS PositivePayFileColumnValueReplacements (
+  ReplacementID serial PRIMARY KEY,
+  ColumnID integer,
+  TextToFind varchar(100),
+  TextToReplace varchar(100)
+);
+
+-- A bank's overrides of NACHA header fields (NonStandardACHSetting).
+CREATE TABLE IF NOT EXISTS NonStandardACHSettings (
+  ID serial PRIMARY KEY,
+  BankID integer,
+  RecordType integer,
+  SettingTypeID integer,
+  OverrideValue varchar(100)
+);
+
+-- Delinquency processes (DelinquencyProcess(row)); their stages are DelinquencyStages.
+CREATE TABLE IF NOT EXISTS DelinquencyProcesses (
+  ProcessID serial PRIMARY KEY,
+  ProcessName varchar(100),
+  ProcessType integer NOT NULL DEFAULT 0,
+  ProcessOrder integer NOT NULL DEFAULT 0,
+  SingleStepProcess boolean NOT NULL DEFAULT false,
+  CombineFees boolean NOT NULL DEFAULT false,
+  GroupTransactions boolean NOT NULL DEFAULT false,
+  DaysToStartProcess integer NOT NULL DEFAULT 0,
+  MinimumBalance numeric(19,4) NOT NULL DEFAULT 0,
+  MaximumBalance numeric(19,4) NOT NULL DEFAULT 0,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+-- Kinds of delinquency fees (DelinquencyFeeType(row)).
+CREATE TABLE IF NOT EXISTS DelinquencyFeeTypes (
+  FeeTypeID serial PRIMARY KEY,
+  FeeTypeName varchar(100),
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+-- Reasons a delinquency is processed by hand only (frmManualProcessReason, GetManualReasonID).
+CREATE TABLE IF NOT EXISTS ManualProcessReasons (
+  ID serial PRIMARY KEY,
+  ReasonText varchar(255),
+  CreatedBy integer,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+-- Homeowner accounts kept out of late fees or interest for a time (ucLateFeeExceptions).
+CREATE TABLE IF NOT EXISTS LateFeeExceptions (
+  ExceptionID serial PRIMARY KEY,
+  UnitAccountID integer,
+  StartDate timestamp,
+  EndDate timestamp,
+  LateFee boolean NOT NULL DEFAULT true,
+  Interest boolean NOT NULL DEFAULT false,
+  Delinquency boolean NOT NULL DEFAULT false,
+  Reason varchar(255),
+  CreatedBy integer,
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+-- Delinquency letter batches and their letters (frmBatchReprint).
+CREATE TABLE IF NOT EXISTS DelinquencyPrintBatches (
+  BatchID serial PRIMARY KEY,
+  BatchDate timestamp,
+  CreatedBy integer,
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP
+);
+
+CREATE TABLE IF NOT EXISTS DelinquencyPrintBatchItems (
+  ItemID serial PRIMARY KEY,
+  BatchID integer,
+  DelinquencyID integer,
+  DelinquencyActionID integer,
+  TemplateID integer,
+  ClientID integer,
+  GroupID integer,
+  AsOfDate timestamp,
+  TAcctID integer,
+  SendToAllAddresses boolean NOT NULL DEFAULT false,
+  OverrideMailMatrix boolean NOT NULL DEFAULT false,
+  MailingType integer,
+  CreatedBy integer
+);
+
+-- Late-fee processes (002 LateFeeProcess; SaveLateFeeProcess).
+CREATE TABLE IF NOT EXISTS LateFeeProcesses (
+  LateFeeProcessID serial PRIMARY KEY,
+  ClientID integer,
+  ProcessName varchar(100),
+  Amount numeric(19,4),
+  Percentage numeric(19,4),
+  MinimumBalance numeric(19,4),
+  DaysLate integer,
+  PostingCodeID integer,
+  CreatedBy integer,
+  LastModified timestamp,
   IsDeleted boolean NOT NULL DEFAULT false
 );
