@@ -203,12 +203,11 @@ BEGIN
 END $$;
 
 -- An account with its client's module and AR basis, its alternate status name and its
--- transaction account extension (UnitAccount's constructor).
+-- transaction account extension (UnitAccounts.TAcctExt; UnitAccount's constructor).
 DROP VIEW IF EXISTS UnitAccountDetail CASCADE;
 CREATE VIEW UnitAccountDetail AS
   SELECT ua.*, c.MainModule, c.ARBasis,
-         (SELECT s.AlternateStatus FROM AlternateStatuses s WHERE s.AlternateStatusID = ua.AlternateStatusID) AS AlternateStatus,
-         0 AS TAcctExt
+         (SELECT s.AlternateStatus FROM AlternateStatuses s WHERE s.AlternateStatusID = ua.AlternateStatusID) AS AlternateStatus
   FROM UnitAccounts ua JOIN Clients c ON c.ClientID = ua.ClientID;
 
 -- CommonFunctions.LoadUnitAccount and the account screens: "EXEC LoadUnitAccount <UnitAccountID>".
@@ -334,7 +333,7 @@ $$;
 -- time, and since the start of the client's fiscal year): the row Account's constructor reads.
 DROP VIEW IF EXISTS AccountDetail CASCADE;
 CREATE VIEW AccountDetail AS
-  SELECT a.*, coalesce(a.BankID, 0) > 0 AS IsBankLink,
+  SELECT a.*,
          t.AccountType, coalesce(t.DebitPositive, false) AS DebitPositive,
          (SELECT ac.CategoryName FROM AccountCategories ac WHERE ac.AcctCategoryID = a.AcctCategoryID) AS CategoryName,
          coalesce((SELECT sum(CASE WHEN g.Debit = coalesce(t.DebitPositive, true) THEN g.Amount ELSE -g.Amount END)
