@@ -913,3 +913,431 @@ RETURNS TABLE (ClientID integer, ARBasis integer, APBasis integer, APGLAccountID
 LANGUAGE sql STABLE AS $$
   SELECT c.ClientID, c.ARBasis, c.APBasis, c.APGLAccountID, c.RetainedEarningsGLAccountID, c.FYStartMonth FROM Clients c WHERE c.ClientID = $1
 $$;
+
+-- ===== Change of owner wizard (frmChangeOwnerWizard) and its ledger steps =====
+
+-- An account's transactions in one transaction account as ARTransaction reads them, with their
+-- posting code and how much of each has been applied.
+CREATE OR REPLACE VIEW ua_transaction_rows AS
+  SELECT t.ARTransactionID, t.PostingDate, t.PostingCodeID, t.Amount, t.Description, t.UnitAccountID, t.TAcctID, t.ClientID, t.GLTransactionID,
+         t.PaymentType, t.RefNumber, t.Source, t.BatchID, t.SplitLinkID, t.Reversed, t.ReversalID, t.ChangedID, t.ShowReversal, t.Refund,
+         t.RefundInvoiceID, t.ARBasis, t.ACH, t.ACHDefID, t.InterestApplied, t.IsInterest, t.SupportingText, t.CCID AS CostCenterID, t.CCID,
+         t.InDispute, t.DelinquencyID, t.PartiallyReversed, t.PartialReversalID, t.LockboxRecordID, t.DateCreated, t.IsDeleted,
+         pc.PostingCode, pc.Type AS PostingCodeType,
+         COALESCE((SELECT sum(ap.Amount) FROM AppliedPayments ap WHERE (ap.ARTransChargeID = t.ARTransactionID OR ap.ARTransPaymentID = t.ARTransactionID)
+                   AND NOT COALESCE(ap.IsDeleted, false) AND NOT ap.Reversed), 0)::numeric(19,4) AS AppliedAmount
+  FROM ARTransactions t LEFT JOIN PostingCodes pc ON pc.PostingCodeID = t.PostingCodeID;
+
+-- All of them (history), or those still open (not reversed, not fully applied).
+CREATE OR REPLACE FUNCTION LoadUnitTransactionAccountDetailsCOO(UnitAccountID integer, TAcctID integer)
+RETURNS SETOF ua_transaction_rows LANGUAGE sql STABLE AS $$
+  SELECT * FROM ua_transaction_rows r WHERE r.UnitAccountID = $1 AND r.TAcctID = $2 AND NOT r.IsDeleted ORDER BY r.PostingDate, r.ARTransactionID
+$$;
+CREATE OR REPLACE FUNCTION LoadUnitTransactionAccountDetailsCOOOpen(UnitAccountID integer, TAcctID integer)
+RETURNS SETOF ua_transaction_rows LANGUAGE sql STABLE AS $$
+  SELECT * FROM ua_transaction_rows r WHERE r.UnitAccountID = $1 AND r.TAcctID = $2 AND NOT r.IsDeleted AND NOT r.Reversed AND r.ReversalID = 0
+    AND abs(r.Amount) > abs(r.AppliedAmount) ORDER BY r.PostingDate, r.ARTransactionID
+$$;
+
+-- The refunds of an account (a refund charge applied to the payment it gives back).
+CREATE OR REPLACE FUNCTION GetRefundTransactionIDS(UnitAccountID integer)
+RETURNS TABLE (RefundTransactionID integer, RefundedTransactionID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT r.ARTransactionID, ap.ARTransPaymentID FROM ARTransactions r
+  JOIN AppliedPayments ap ON ap.ARTransChargeID = r.ARTransactionID AND NOT COALESCE(ap.IsDeleted, false) AND NOT ap.Reversed
+  WHERE r.UnitAccountID = $1 AND r.Refund AND NOT r.IsDeleted
+$$;
+-- The payments of an account that are applied to a refund (they may not be reversed or moved).
+CREATE OR REPLACE FUNCTION GetARTransactionPaymentIDSOnRefund(UnitAccountID integer)
+RETURNS TABLE (ARTransactionID integer, RefundTransactionID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT g.RefundedTransactionID, g.RefundTransactionID FROM GetRefundTransactionIDS($1) g
+$$;
+
+-- The applications of a payment to charges.
+CREATE OR REPLACE FUNCTION LoadAppliedPaymentsByPaymentTransaction(ARTransactionID integer)
+RETURNS TABLE (ID integer, ARTransChargeID integer, ARTransPaymentID integer, Amount numeric, GLTransactionID integer, PostingDate timestamp,
+               LastReversalDate timestamp, OrigPostingDate timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT ap.ID, ap.ARTransChargeID, ap.ARTransPaymentID, ap.Amount, ap.GLTransactionID, ap.PostingDate, ap.ReversalDate, p.PostingDate
+  FROM AppliedPayments ap LEFT JOIN ARTransactions p ON p.ARTransactionID = ap.ARTransPaymentID
+  WHERE ap.ARTransPaymentID = $1 AND NOT COALESCE(ap.IsDeleted, false) AND NOT ap.Reversed ORDER BY ap.PostingDate, ap.ID
+$$;
+
+-- FrmApplicationTimeline: every application to or of a transaction, reversed ones with their date.
+CREATE OR REPLACE FUNCTION GetAppliedPaymentsTimeline(ARTransactionID integer)
+RETURNS TABLE (ID integer, ARTransChargeID integer, ARTransPaymentID integer, ApplicationDate timestamp, Amount numeric, Reversed boolean, ReversalDate timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT ap.ID, ap.ARTransChargeID, ap.ARTransPaymentID, ap.PostingDate, ap.Amount, ap.Reversed, ap.ReversalDate FROM AppliedPayments ap
+  WHERE (ap.ARTransChargeID = $1 OR ap.ARTransPaymentID = $1) AND NOT COALESCE(ap.IsDeleted, false) ORDER BY ap.PostingDate, ap.ID
+$$;
+
+-- A transaction's applications reversed as of a date (it moves to the new owner).
+CREATE OR REPLACE FUNCTION ClearAppliedPaymentsByARTransactionID(ARTransactionID integer, ReversalDate timestamp, UserID integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE AppliedPayments SET Reversed = true, ReversalDate = COALESCE($2, LOCALTIMESTAMP), LastModified = LOCALTIMESTAMP, ModifiedBy = $3
+  WHERE (ARTransChargeID = $1 OR ARTransPaymentID = $1) AND NOT Reversed AND NOT COALESCE(IsDeleted, false)
+$$;
+
+-- The interest charged on an account's transactions.
+CREATE OR REPLACE FUNCTION GetAppliedInterestsByUnitAccountID(UnitAccountID integer)
+RETURNS TABLE (ID integer, ARTransactionID integer, InterestARTransactionID integer, Amount numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT a.ID, a.ARTransactionID, a.InterestARTransactionID, a.Amount FROM AppliedInterest a WHERE a.UnitAccountID = $1 AND NOT a.IsDeleted ORDER BY a.ID
+$$;
+-- An interest record moved with its transactions to the new owner's account.
+CREATE OR REPLACE FUNCTION TransferAppliedInterest(OrigTransactionID integer, NewTransactionID integer, OrigInterestTransactionID integer, NewInterestTransactionID integer, NewUnitAccountID integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE AppliedInterest SET ARTransactionID = $2, InterestARTransactionID = $4, UnitAccountID = $5
+  WHERE ARTransactionID = $1 AND InterestARTransactionID = $3 AND NOT IsDeleted
+$$;
+
+-- The open deposit of an association's bank account (the user's own where several may be
+-- open), a new one when there is none; its ID comes back.
+CREATE OR REPLACE FUNCTION GetOpenDepositID(ClientID integer, AccountID integer, UserID integer, AllowMultiple integer)
+RETURNS TABLE (DepositID integer) LANGUAGE plpgsql AS $$
+DECLARE id integer;
+BEGIN
+  SELECT d.DepositID INTO id FROM Deposits d
+  WHERE d.ClientID = $1 AND d.AccountID = $2 AND NOT d.IsClosed AND NOT d.IsDeleted AND (COALESCE($4, 0) = 0 OR d.CreatedBy = $3)
+  ORDER BY d.DepositID DESC LIMIT 1;
+  IF id IS NULL THEN
+    INSERT INTO Deposits (ClientID, AccountID, DepositDate, CreatedBy) VALUES ($1, $2, LOCALTIMESTAMP::date, $3) RETURNING Deposits.DepositID INTO id;
+  END IF;
+  RETURN QUERY SELECT id;
+END $$;
+
+-- A closed violation's notes and pictures copied to the violation that replaces it.
+CREATE OR REPLACE FUNCTION CopyNotesPicsAndRecs(Mode integer, OldViolationID integer, NewViolationID integer)
+RETURNS void LANGUAGE sql AS $$
+  INSERT INTO Notes (RefID, RefType, Note, NoteDate) SELECT $3, n.RefType, n.Note, n.NoteDate FROM Notes n WHERE n.RefType = 5 AND n.RefID = $2 AND NOT n.IsDeleted;
+  INSERT INTO PicRecs (RefID, RefType, Description, PicRecBLOB) SELECT $3, p.RefType, p.Description, p.PicRecBLOB FROM PicRecs p WHERE p.RefType = 5 AND p.RefID = $2 AND NOT p.IsDeleted;
+$$;
+
+-- A home sale alert done with: tied to the new owner's account.
+CREATE OR REPLACE FUNCTION CleanUpREDSAlertData(SourceID integer, UnitAccountID integer)
+RETURNS void LANGUAGE sql AS $$ UPDATE REDSAlertData SET UnitAccountID = $2, Processed = true WHERE SourceID = $1 $$;
+
+-- A transaction's description changed.
+CREATE OR REPLACE FUNCTION UpdateARTransactionText(ARTransactionID integer, Description text, UserID integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE ARTransactions SET Description = $2, LastModified = LOCALTIMESTAMP, ModifiedBy = $3 WHERE ARTransactions.ARTransactionID = $1
+$$;
+
+-- The home's violations with their item.
+CREATE OR REPLACE FUNCTION LoadViolationsCOW(UnitID integer)
+RETURNS TABLE (ViolationID integer, ViolationNumber varchar, ClientID integer, UnitID integer, UnitAccountID integer, KBItemID integer, ItemName varchar,
+               ViolationDate timestamp, ViolationType integer, Status integer)
+LANGUAGE sql STABLE AS $$
+  SELECT v.ViolationID, v.ViolationNumber, v.ClientID, v.UnitID, v.UnitAccountID, v.KBItemID, i.ItemName::varchar, v.ViolationDate, v.ViolationType, v.Status
+  FROM Violations v LEFT JOIN KBItems i ON i.KBItemID = v.KBItemID
+  WHERE NOT v.IsDeleted AND (v.UnitID = $1 OR v.UnitAccountID IN (SELECT ua.UnitAccountID FROM UnitAccounts ua WHERE ua.UnitID = $1))
+  ORDER BY v.ViolationDate, v.ViolationID
+$$;
+
+-- The home's maintenance problems (RefType 3 a home) with their item, status and notes; the
+-- wizard sends the viewer's filter values, of which the record alone matters here.
+CREATE OR REPLACE FUNCTION LoadProblemsCOW(RefType integer, RefID integer, p3 integer, p4 integer, p5 integer, p6 integer, p7 integer, p8 integer,
+  p9 integer, p10 integer, p11 integer, p12 integer, p13 integer, p14 timestamp, p15 timestamp, p16 integer, p17 integer, p18 integer, p19 integer,
+  p20 integer, p21 integer, p22 integer, UserID integer)
+RETURNS TABLE (ProblemID integer, GroupID integer, ClientID integer, RefType integer, RefID integer, LocX integer, LocY integer, Latitude numeric,
+               Longitude numeric, KBCatID integer, KBItemID integer, ItemName varchar, ProblemDate timestamp, Status integer, ActualStatus integer,
+               ProblemStatusID integer, Source integer, Print boolean, VendorID integer, WorkOrderNumber varchar, Description text,
+               DeadlineDate timestamp, InspectorID integer, PrintTemplateID integer, AllNotes text)
+LANGUAGE sql STABLE AS $$
+  SELECT m.ProblemID, m.GroupID, m.ClientID, m.RefType, m.RefID, 0, 0, 0::numeric, 0::numeric, m.KBCatID, m.KBItemID, i.ItemName::varchar, m.ProblemDate,
+         m.Status, m.Status, m.ProblemStatusID, 0, false, 0, m.WorkOrderNumber, m.Description, NULL::timestamp, 0, 0,
+         (SELECT string_agg(n.Note, E'\n' ORDER BY n.NoteID) FROM Notes n WHERE n.RefType = 6 AND n.RefID = m.ProblemID AND NOT n.IsDeleted)
+  FROM MaintenanceProblems m LEFT JOIN KBItems i ON i.KBItemID = m.KBItemID
+  WHERE m.RefType = $1 AND m.RefID = $2 AND NOT m.IsDeleted ORDER BY m.ProblemDate, m.ProblemID
+$$;
+
+-- frmProblem / FrmManageMaintStatuses / the wizard: the maintenance statuses.
+CREATE OR REPLACE FUNCTION LoadProblemStatuses()
+RETURNS TABLE (StatusID integer, Status varchar, BaseType integer, SystemType integer)
+LANGUAGE sql STABLE AS $$ SELECT s.StatusID, s.Status, s.BaseType, s.SystemType FROM ProblemStatuses s WHERE NOT s.IsDeleted ORDER BY s.BaseType, s.Status $$;
+
+-- ===== NSF wizard and statements =====
+
+-- frmNFSWizard: the returned-check fee of the association (the company's where it has none).
+CREATE OR REPLACE FUNCTION GetNSFFeeForClient(ClientID integer)
+RETURNS TABLE (NSFFee numeric) LANGUAGE sql STABLE AS $$
+  SELECT COALESCE(NULLIF(c.NSFFee, 0), (SELECT m.NSFFee FROM MgmtCoSettings m LIMIT 1), 0) FROM Clients c WHERE c.ClientID = $1
+$$;
+
+-- The templates of a usage type.
+CREATE OR REPLACE FUNCTION LoadTemplates(UsageType integer)
+RETURNS TABLE (TemplateID integer, Name varchar, UsageType integer, ClientID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT t.TemplateID, t.Name, t.UsageType, t.ClientID FROM Templates t WHERE NOT t.IsDeleted AND (t.UsageType = $1 OR $1 IS NULL) ORDER BY t.Name
+$$;
+
+-- The bank of the association's statement (its first active bank account's bank).
+CREATE OR REPLACE FUNCTION LoadBankForClientStatement(ClientID integer)
+RETURNS SETOF Banks LANGUAGE sql STABLE AS $$
+  SELECT b.* FROM Banks b WHERE b.BankID = (SELECT a.BankID FROM Accounts a WHERE a.ClientID = $1 AND a.BankID > 0 AND NOT a.IsDeleted AND NOT a.Inactive
+                                            ORDER BY a.Reserve, a.AccountNumber LIMIT 1) AND NOT b.IsDeleted
+$$;
+
+-- The association's coupon and late-fee settings (its lockbox code: that of its lockbox
+-- payment posting code).
+CREATE OR REPLACE FUNCTION LoadClientCouponSettings(ClientID integer)
+RETURNS TABLE (ClientID integer, ClientCode varchar, LockboxCode varchar, StatementLateDays integer, StatementLateFee numeric,
+               StatementLateFeePercentage numeric, StatementLateFeeType integer, VPC varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientCode,
+         (SELECT p.LockboxCode FROM PostingCodes p WHERE p.ClientID = c.ClientID AND p.LockBoxFlag AND NOT p.IsDeleted ORDER BY p.PostingCodeID LIMIT 1),
+         c.StatementLateDays, c.StatementLateFee, c.StatementLateFeePercentage, c.StatementLateFeeType, c.ClientCode
+  FROM Clients c WHERE c.ClientID = $1
+$$;
+
+-- The contacts of an account a statement goes to, with their mail / email choices for
+-- statements and delinquency letters, and the address mail goes to (the home's where the
+-- contact's is the same as the unit).
+CREATE OR REPLACE FUNCTION GetStatementDetails(UnitAccountID integer)
+RETURNS TABLE (ContactID integer, DisplayName varchar, IsPrimary boolean, MailStatement boolean, Email boolean, DelMailStatement boolean, DelEmail boolean,
+               EmailAddress varchar, r_InCareOf varchar, r_UnitNumber varchar, r_Address1 varchar, r_Address2 varchar, r_City varchar, r_State varchar,
+               r_ZipCode varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ContactID, c.DisplayName, l.IsPrimary,
+         COALESCE(s.Mail, true), COALESCE(s.Email, false), COALESCE(d.Mail, true), COALESCE(d.Email, false), c.Email1, c.InCareOf,
+         CASE WHEN c.SameAsUnit THEN u.UnitNumber ELSE c.UnitNumber END, CASE WHEN c.SameAsUnit THEN u.Address1 ELSE c.Address1 END,
+         CASE WHEN c.SameAsUnit THEN u.Address2 ELSE c.Address2 END, CASE WHEN c.SameAsUnit THEN u.City ELSE c.City END,
+         CASE WHEN c.SameAsUnit THEN u.State ELSE c.State END, CASE WHEN c.SameAsUnit THEN u.ZipCode ELSE c.ZipCode END
+  FROM LinkContactToUnitAccount l JOIN Contacts c ON c.ContactID = l.ContactID AND NOT c.IsDeleted
+  JOIN UnitAccounts ua ON ua.UnitAccountID = l.UnitAccountID LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  LEFT JOIN LATERAL (SELECT m.Mail, m.Email FROM GetMailingMatrixItemForUser('Statements', 0, c.ContactID) m LIMIT 1) s ON true
+  LEFT JOIN LATERAL (SELECT m.Mail, m.Email FROM GetMailingMatrixItemForUser('Delinquency Letters', 0, c.ContactID) m LIMIT 1) d ON true
+  WHERE l.UnitAccountID = $1 AND NOT l.IsDeleted AND (l.IsOwner OR l.IsPrimary OR NOT l.IsOccupant)
+  ORDER BY l.IsPrimary DESC, c.ContactID
+$$;
+
+-- Statements / frmRunStatements / frmNFSWizard: a statement's record (its document already
+-- stored under its ID) tied to the association, account and period.
+CREATE OR REPLACE FUNCTION SaveStatement(StatementID integer, ClientID integer, UnitAccountID integer, RefID integer, RefType integer,
+  PreviousDate timestamp, StatementDate timestamp, UserID integer)
+RETURNS void LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE Statements s SET ClientID = $2, UnitAccountID = $3, RefID = $4, RefType = $5, PreviousDate = $6, StatementDate = $7, LastModified = LOCALTIMESTAMP, ModifiedBy = $8
+  WHERE s.StatementID = $1;
+  IF NOT FOUND THEN
+    INSERT INTO Statements (StatementID, ClientID, UnitAccountID, RefID, RefType, PreviousDate, StatementDate, CreatedBy) VALUES ($1, $2, $3, $4, $5, $6, $7, $8);
+  END IF;
+END $$;
+
+-- ===== ACH payment plans by bank (frmClientAndUnitAccountSelect, ACH file generation) =====
+
+-- The active plans drafted through a bank: those of the accounts whose group's (else the
+-- association's) ACH bank account is at that bank. PaymentPlanType 0 recurring, 1 one time.
+CREATE OR REPLACE FUNCTION ach_plans(BankID integer, ClientID integer, PaymentPlanType integer)
+RETURNS TABLE (ACHPaymentPlanID integer, ACHDefinitionID integer, UnitAccountID integer, UnitAccountNumber varchar, ClientID integer, ClientName varchar,
+               EIN varchar, ACHDescription varchar, GroupID integer, TAcctID integer, DefaultTransAccountID integer, PostingCodeID integer,
+               IsManual boolean, ManualAmount numeric, StartDate timestamp, EndDate timestamp, FromWeb boolean, Hold boolean, ACHCompanyID varchar,
+               LotNumber integer, UnitNumber varchar, UnitAddress1 varchar, Active boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT p.ACHPaymentPlanID, p.ACHDefinitionID, ua.UnitAccountID, ua.AccountNumber, c.ClientID, c.ClientName, c.EIN, c.ACHDescription,
+         COALESCE(u.GroupID, ua.GroupID), p.TAcctID, client_default_tacct(c.ClientID), p.PostingCodeID, p.IsManual, p.ManualAmount, p.StartDate, p.EndDate,
+         d.IsApiUser, ua.Hold OR ua.AccountingHold, a.ACHCompanyIDString, u.LotNumber, u.UnitNumber, u.Address1, NOT c.InActive
+  FROM ACHPaymentPlans p
+  JOIN ACHDefinitions d ON d.ACHDefinitionID = p.ACHDefinitionID AND d.IsActive AND NOT d.IsDeleted
+  JOIN UnitAccounts ua ON ua.UnitAccountID = p.UnitAccountID AND NOT ua.IsDeleted
+  JOIN Clients c ON c.ClientID = ua.ClientID AND NOT c.IsDeleted
+  LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  LEFT JOIN Groups g ON g.GroupID = COALESCE(u.GroupID, ua.GroupID)
+  JOIN Accounts a ON a.AccountID = COALESCE(NULLIF(g.ACHAccountID, 0),
+                      (SELECT x.AccountID FROM Accounts x WHERE x.ClientID = c.ClientID AND x.ACHAccount AND NOT x.IsDeleted ORDER BY x.AccountID LIMIT 1))
+  WHERE p.IsActive AND NOT p.IsDeleted AND p.PaymentPlanType = $3 AND a.BankID = $1 AND ($2 IS NULL OR c.ClientID = $2)
+  ORDER BY c.ClientID, d.IsApiUser, ua.AccountNumber
+$$;
+CREATE OR REPLACE FUNCTION GetACHUnitPaymentPlansByBank(BankID integer)
+RETURNS TABLE (ACHPaymentPlanID integer, ACHDefinitionID integer, UnitAccountID integer, UnitAccountNumber varchar, ClientID integer, ClientName varchar,
+               EIN varchar, ACHDescription varchar, GroupID integer, TAcctID integer, DefaultTransAccountID integer, PostingCodeID integer,
+               IsManual boolean, ManualAmount numeric, StartDate timestamp, EndDate timestamp, FromWeb boolean, Hold boolean, ACHCompanyID varchar,
+               LotNumber integer, UnitNumber varchar, UnitAddress1 varchar, Active boolean)
+LANGUAGE sql STABLE AS $$ SELECT * FROM ach_plans($1, NULL, 0) $$;
+CREATE OR REPLACE FUNCTION GetACHUnitPaymentAndPlansByBankByClient(BankID integer, ClientID integer)
+RETURNS TABLE (ACHPaymentPlanID integer, ACHDefinitionID integer, UnitAccountID integer, UnitAccountNumber varchar, ClientID integer, ClientName varchar,
+               EIN varchar, ACHDescription varchar, GroupID integer, TAcctID integer, DefaultTransAccountID integer, PostingCodeID integer,
+               IsManual boolean, ManualAmount numeric, StartDate timestamp, EndDate timestamp, FromWeb boolean, Hold boolean, ACHCompanyID varchar,
+               LotNumber integer, UnitNumber varchar, UnitAddress1 varchar, Active boolean)
+LANGUAGE sql STABLE AS $$ SELECT * FROM ach_plans($1, $2, 0) $$;
+CREATE OR REPLACE FUNCTION GetOneTimeACHUnitPaymentPlansByBank(BankID integer)
+RETURNS TABLE (ACHPaymentPlanID integer, ACHDefinitionID integer, UnitAccountID integer, UnitAccountNumber varchar, ClientID integer, ClientName varchar,
+               EIN varchar, ACHDescription varchar, GroupID integer, TAcctID integer, DefaultTransAccountID integer, PostingCodeID integer,
+               IsManual boolean, ManualAmount numeric, StartDate timestamp, EndDate timestamp, FromWeb boolean, Hold boolean, ACHCompanyID varchar,
+               LotNumber integer, UnitNumber varchar, UnitAddress1 varchar, Active boolean)
+LANGUAGE sql STABLE AS $$ SELECT * FROM ach_plans($1, NULL, 1) $$;
+CREATE OR REPLACE FUNCTION GetOneTimeACHUnitPaymentPlansByBankByClient(BankID integer, ClientID integer)
+RETURNS TABLE (ACHPaymentPlanID integer, ACHDefinitionID integer, UnitAccountID integer, UnitAccountNumber varchar, ClientID integer, ClientName varchar,
+               EIN varchar, ACHDescription varchar, GroupID integer, TAcctID integer, DefaultTransAccountID integer, PostingCodeID integer,
+               IsManual boolean, ManualAmount numeric, StartDate timestamp, EndDate timestamp, FromWeb boolean, Hold boolean, ACHCompanyID varchar,
+               LotNumber integer, UnitNumber varchar, UnitAddress1 varchar, Active boolean)
+LANGUAGE sql STABLE AS $$ SELECT * FROM ach_plans($1, $2, 1) $$;
+
+-- ===== Transaction account helpers =====
+
+-- The transaction ledgers: a payment code's charge code and a charge code's payment code (the
+-- code that undoes it).
+CREATE OR REPLACE FUNCTION GetPostingCodeFromPaymentID(PostingCodeID integer)
+RETURNS SETOF PostingCodes LANGUAGE sql STABLE AS $$
+  SELECT p.* FROM PostingCodes p WHERE NOT p.IsDeleted
+    AND (p.PostingCodeID = (SELECT o.ChargePostingCodeID FROM PostingCodes o WHERE o.PostingCodeID = $1) OR p.PaymentPostingCodeID = $1)
+  ORDER BY p.PostingCodeID LIMIT 1
+$$;
+CREATE OR REPLACE FUNCTION GetPostingCodeFromChargeID(PostingCodeID integer)
+RETURNS SETOF PostingCodes LANGUAGE sql STABLE AS $$
+  SELECT p.* FROM PostingCodes p WHERE NOT p.IsDeleted
+    AND (p.PostingCodeID = (SELECT o.PaymentPostingCodeID FROM PostingCodes o WHERE o.PostingCodeID = $1) OR p.ChargePostingCodeID = $1)
+  ORDER BY p.PostingCodeID LIMIT 1
+$$;
+
+-- Whether a transaction has a lockbox document of a kind (0 check image, 1 e-payment, 2 coupon).
+CREATE OR REPLACE FUNCTION HasBankDocument(ARTransactionID integer, DocType integer)
+RETURNS TABLE (HasDocument boolean) LANGUAGE sql STABLE AS $$
+  SELECT EXISTS (SELECT 1 FROM LinkARTransactionToLockboxDocument l WHERE l.ARTransactionID = $1 AND l.DocType = $2 AND NOT l.IsDeleted AND l.DocumentID > 0)
+$$;
+
+-- frmUnitAccountTransactionAccounts / frmTransferTransactions / the AP presenter: an account's
+-- transaction accounts with their balances.
+CREATE OR REPLACE FUNCTION LoadUnitTransactionAccountSummary(UnitAccountID integer)
+RETURNS TABLE (TAcctID integer, TAcctName varchar, IsDefault boolean, AccountNumber varchar, Balance numeric, DelinquencyStatus varchar,
+               AlternateStatus varchar, HasException boolean, MainModule integer)
+LANGUAGE sql STABLE AS $$
+  SELECT t.TAcctID, t.TAcctName, COALESCE(l.IsDefault, false), ua.AccountNumber, ua_balance(ua.UnitAccountID, NULL, t.TAcctID),
+         (CASE WHEN EXISTS (SELECT 1 FROM ARTransactions x WHERE x.UnitAccountID = ua.UnitAccountID AND x.TAcctID = t.TAcctID AND x.DelinquencyID > 0 AND NOT x.IsDeleted)
+               THEN 'In Delinquency' ELSE '' END)::varchar,
+         s.AlternateStatus, ua.AccountingHold, c.MainModule
+  FROM UnitAccounts ua JOIN Clients c ON c.ClientID = ua.ClientID
+  JOIN LinkClientToTransactionAccount l ON l.ClientID = ua.ClientID AND NOT COALESCE(l.IsDeleted, false)
+  JOIN TransactionAccounts t ON t.TAcctID = l.TAcctID AND NOT t.IsDeleted
+  LEFT JOIN AlternateStatuses s ON s.AlternateStatusID = ua.AlternateStatusID
+  WHERE ua.UnitAccountID = $1
+  ORDER BY COALESCE(l.IsDefault, false) DESC, t.TAcctName
+$$;
+
+-- frmSelectCOAClients: the associations a chart of accounts change may be copied to, each
+-- with whether it already has one of the accounts. The form hands over its filter on the
+-- accounts (a.AccountNumber = ...) as text.
+CREATE OR REPLACE FUNCTION LoadCOAPropagationClients(AccountFilter text)
+RETURNS TABLE (ClientID integer, ClientName varchar, "Exists" boolean) LANGUAGE plpgsql STABLE AS $$
+BEGIN
+  RETURN QUERY EXECUTE 'SELECT c.ClientID, c.ClientName::varchar, EXISTS (SELECT 1 FROM Accounts a WHERE a.ClientID = c.ClientID AND NOT a.IsDeleted '
+    || COALESCE($1, '') || ') FROM Clients c WHERE NOT c.IsDeleted ORDER BY c.ClientName';
+END $$;
+
+-- ===== Architectural setup of an association (frmChangeClientDetailsInfo) =====
+
+-- The architectural fee types; the association's posting code for each; the processes it uses.
+CREATE OR REPLACE FUNCTION LoadArchitecturalFeeTypes()
+RETURNS TABLE (FeeTypeID integer, FeeTypeName varchar)
+LANGUAGE sql STABLE AS $$ SELECT f.FeeTypeID, f.FeeTypeName FROM ArchitecturalFeeTypes f WHERE NOT f.IsDeleted ORDER BY f.FeeTypeName $$;
+CREATE OR REPLACE FUNCTION LoadArchitecturalClientFeeTypeSettings(ClientID integer)
+RETURNS TABLE (ClientID integer, FeeTypeID integer, PostingCodeID integer, PostingCode varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT s.ClientID, s.FeeTypeID, s.PostingCodeID, p.PostingCode FROM ClientArchitecturalFeeTypeSettings s
+  LEFT JOIN PostingCodes p ON p.PostingCodeID = s.PostingCodeID WHERE s.ClientID = $1 ORDER BY s.FeeTypeID
+$$;
+CREATE OR REPLACE FUNCTION LoadArchitecturalClientAssignments(ClientID integer)
+RETURNS TABLE (ClientID integer, ProcessID integer)
+LANGUAGE sql STABLE AS $$ SELECT a.ClientID, a.ProcessID FROM ClientArchitecturalAssignments a WHERE a.ClientID = $1 ORDER BY a.ProcessID $$;
+
+-- The association's own settings for an architectural process's stages dropped, so the
+-- process's master settings apply again.
+CREATE OR REPLACE FUNCTION ARC_ResetClientProcessToMasterSettings(ClientID integer, ProcessID integer, UserID integer)
+RETURNS void LANGUAGE sql AS $$
+  DELETE FROM ClientStageOverrides o WHERE o.ClientID = $1 AND o.StageID IN (SELECT s.StageID FROM NotificationStages s WHERE s.ProcessID = $2)
+$$;
+
+-- ===== Setup report (frmClientInfo) =====
+
+-- One row of checks on what an association's setup has and lacks: chart of accounts, banks,
+-- posting codes, vendors, billing, groups, homes, accounts and contacts, compliance.
+CREATE OR REPLACE FUNCTION SetupReportForClient(ClientID integer)
+RETURNS TABLE (MasterChartOfAccounts boolean, ClientChartOfAccounts boolean, HasBankAccount boolean, APBasis boolean, HasAPIfAccrual boolean,
+  ARBasis boolean, HasARIfAccrual boolean, HasIncomeAccount boolean, HasExpenseAccount boolean, HasEquityAccount boolean,
+  HasAtLeastOneAssignedBank boolean, PrimaryBankLinkAssigned boolean, BankHasRoutingNumber boolean, PrimaryBankLinkHasActiveAccountNumber boolean,
+  CheckStartingNumberSet boolean, HasACHAccount boolean, HasAcctCategories boolean, UsesAcctCategories boolean, BankHasName boolean,
+  BankHasMgmtCoID boolean, BankHasRemitAddr boolean, HasLockboxSetup boolean, HasTransactionAccount boolean, HasChargePostingCode boolean,
+  HasPaymentPostingCode boolean, PaymentPostingCodeHasLockboxCode boolean, ChargePostingCodeHasACHFlag boolean, HasFinePostingCode boolean,
+  HasDelinquencyProcessAssigned boolean, HasDelinquencyStage boolean, HasInterestProcess boolean, HasClientVendors boolean,
+  VendorAddressesAreGood boolean, HasVendorTaxIDs boolean, HasVendorActivityTypes boolean, AllVendorsAssignedToActivityType boolean,
+  HasBillingRecord boolean, HasCurrentBillingRecord boolean, CurrentBillingRecordsCoverAllUnits boolean, ForcedBudgetsHaveBudgets boolean,
+  ClientHasGroup boolean, GroupsHaveUnits boolean, UnitsHaveCurrentUnitAccounts boolean, UnitAccountsHavePrimaryOwners boolean,
+  UnitAccountsHaveAcctNumbers boolean, ContactsHaveMailingAddresses boolean, UnitsHaveAddresses boolean, HasLegalName boolean,
+  ClientHasOfficialAddress boolean, ClientHasBillingAddress boolean, IsAccrualAndHasAPGLAccount boolean, HasRetainedEarningsGLAccount boolean,
+  HasCostCentersIfForced boolean, HasNPComplianceID boolean, HasCompliancePostingCode boolean, HasComplianceTransactionAccount boolean,
+  HasViolationTemplates boolean, HasViolationTemplatesForClient boolean, HasNotificationProcess boolean, AllHaveNotificationStages boolean)
+LANGUAGE sql STABLE AS $$
+  WITH a AS (SELECT x.* FROM Accounts x WHERE x.ClientID = $1 AND NOT x.IsDeleted),
+       bk AS (SELECT b.* FROM Banks b WHERE NOT b.IsDeleted AND b.BankID IN (SELECT a.BankID FROM a WHERE a.BankID > 0)),
+       pc AS (SELECT p.* FROM PostingCodes p WHERE p.ClientID = $1 AND NOT p.IsDeleted),
+       v AS (SELECT w.* FROM Vendors w WHERE w.VendorID IN (SELECT va.VendorID FROM VendorAssignments va WHERE va.RefType = 1 AND va.RefID = $1)),
+       g AS (SELECT y.* FROM Groups y WHERE y.ClientID = $1 AND NOT y.IsDeleted),
+       u AS (SELECT z.* FROM Units z WHERE z.ClientID = $1 AND NOT z.IsDeleted AND NOT z.InActive),
+       ua AS (SELECT q.* FROM UnitAccounts q WHERE q.ClientID = $1 AND NOT q.IsDeleted AND q.IsCurrent),
+       br AS (SELECT r.* FROM BillingRecords r WHERE r.ClientID = $1 AND NOT r.IsDeleted),
+       t AS (SELECT k.AccountTypeID, lower(k.AccountType) AS kind FROM AccountTypes k)
+  SELECT EXISTS (SELECT 1 FROM Accounts m WHERE m.ClientID = 0 AND NOT m.IsDeleted),
+         EXISTS (SELECT 1 FROM a),
+         EXISTS (SELECT 1 FROM a WHERE a.BankID > 0),
+         c.APBasis <> 0,
+         c.APBasis = 0 OR c.APGLAccountID > 0,
+         c.ARBasis <> 0,
+         c.ARBasis = 0 OR EXISTS (SELECT 1 FROM a JOIN t ON t.AccountTypeID = a.AccountTypeID WHERE t.kind LIKE '%receivable%'),
+         EXISTS (SELECT 1 FROM a JOIN t ON t.AccountTypeID = a.AccountTypeID WHERE t.kind LIKE '%income%' OR t.kind LIKE '%revenue%'),
+         EXISTS (SELECT 1 FROM a JOIN t ON t.AccountTypeID = a.AccountTypeID WHERE t.kind LIKE '%expense%'),
+         EXISTS (SELECT 1 FROM a JOIN t ON t.AccountTypeID = a.AccountTypeID WHERE t.kind LIKE '%equity%'),
+         EXISTS (SELECT 1 FROM bk),
+         EXISTS (SELECT 1 FROM a WHERE a.BankID > 0 AND NOT a.Reserve),
+         EXISTS (SELECT 1 FROM bk) AND NOT EXISTS (SELECT 1 FROM bk WHERE COALESCE(bk.RoutingNumber, '') = ''),
+         EXISTS (SELECT 1 FROM a WHERE a.BankID > 0 AND NOT a.Reserve AND NOT a.Inactive AND COALESCE(a.BankAccountNumber, '') <> ''),
+         EXISTS (SELECT 1 FROM a WHERE a.BankID > 0 AND a.StartingCheckNumber > 0),
+         EXISTS (SELECT 1 FROM a WHERE a.ACHAccount),
+         EXISTS (SELECT 1 FROM AccountCategories ac WHERE ac.ClientID = $1 AND NOT ac.IsDeleted),
+         EXISTS (SELECT 1 FROM a WHERE a.AcctCategoryID > 0),
+         EXISTS (SELECT 1 FROM bk) AND NOT EXISTS (SELECT 1 FROM bk WHERE COALESCE(bk.Name, '') = ''),
+         EXISTS (SELECT 1 FROM bk) AND NOT EXISTS (SELECT 1 FROM bk WHERE COALESCE(bk.MgmtCoID, '') = ''),
+         EXISTS (SELECT 1 FROM bk) AND NOT EXISTS (SELECT 1 FROM bk WHERE COALESCE(bk.RemitAddress1, '') = ''),
+         EXISTS (SELECT 1 FROM pc WHERE pc.LockBoxFlag),
+         EXISTS (SELECT 1 FROM LinkClientToTransactionAccount l WHERE l.ClientID = $1 AND NOT COALESCE(l.IsDeleted, false)),
+         EXISTS (SELECT 1 FROM pc WHERE pc.Type = 0),
+         EXISTS (SELECT 1 FROM pc WHERE pc.Type = 1),
+         EXISTS (SELECT 1 FROM pc WHERE pc.Type = 1 AND COALESCE(pc.LockboxCode, '') <> ''),
+         EXISTS (SELECT 1 FROM pc WHERE pc.Type = 0 AND pc.ACHFlag),
+         c.CompliancePostingCodeID > 0 OR EXISTS (SELECT 1 FROM pc WHERE pc.Type = 0 AND (pc.PostingCode ILIKE '%fine%' OR pc.LineItemDescription ILIKE '%fine%')),
+         c.NPDelinquencyID > 0,
+         EXISTS (SELECT 1 FROM DelinquencyStages s WHERE s.ProcessID = c.NPDelinquencyID AND c.NPDelinquencyID > 0),
+         EXISTS (SELECT 1 FROM LinkClientToTransactionAccount l JOIN TransactionAccounts ta ON ta.TAcctID = l.TAcctID
+                 WHERE l.ClientID = $1 AND ta.InterestBearing AND NOT COALESCE(l.IsDeleted, false)),
+         EXISTS (SELECT 1 FROM v),
+         NOT EXISTS (SELECT 1 FROM v WHERE COALESCE(v.Address1, '') = '' OR COALESCE(v.City, '') = ''),
+         NOT EXISTS (SELECT 1 FROM v WHERE v.Requires1099 AND COALESCE(v.FedTaxID, v.EIN, '') = ''),
+         EXISTS (SELECT 1 FROM v WHERE COALESCE(v.PrimaryActivityType, '') <> ''),
+         NOT EXISTS (SELECT 1 FROM v WHERE COALESCE(v.PrimaryActivityType, '') = ''),
+         EXISTS (SELECT 1 FROM br),
+         EXISTS (SELECT 1 FROM br WHERE (br.StartDate IS NULL OR br.StartDate <= LOCALTIMESTAMP) AND (br.EndDate IS NULL OR br.EndDate >= LOCALTIMESTAMP)),
+         EXISTS (SELECT 1 FROM br WHERE (br.StartDate IS NULL OR br.StartDate <= LOCALTIMESTAMP) AND (br.EndDate IS NULL OR br.EndDate >= LOCALTIMESTAMP)) OR NOT EXISTS (SELECT 1 FROM u),
+         c.ForceBudgetedGL = 0 OR EXISTS (SELECT 1 FROM Budgets bu WHERE bu.ClientID = $1 AND NOT bu.IsDeleted),
+         EXISTS (SELECT 1 FROM g),
+         NOT EXISTS (SELECT 1 FROM g WHERE NOT EXISTS (SELECT 1 FROM u WHERE u.GroupID = g.GroupID)),
+         NOT EXISTS (SELECT 1 FROM u WHERE NOT EXISTS (SELECT 1 FROM ua WHERE ua.UnitID = u.UnitID)),
+         NOT EXISTS (SELECT 1 FROM ua WHERE NOT EXISTS (SELECT 1 FROM LinkContactToUnitAccount l WHERE l.UnitAccountID = ua.UnitAccountID AND l.IsPrimary AND NOT l.IsDeleted)),
+         NOT EXISTS (SELECT 1 FROM ua WHERE COALESCE(trim(ua.AccountNumber), '') = ''),
+         NOT EXISTS (SELECT 1 FROM ua JOIN LinkContactToUnitAccount l ON l.UnitAccountID = ua.UnitAccountID AND NOT l.IsDeleted
+                     JOIN Contacts k ON k.ContactID = l.ContactID WHERE NOT k.SameAsUnit AND COALESCE(k.Address1, '') = ''),
+         NOT EXISTS (SELECT 1 FROM u WHERE COALESCE(u.Address1, '') = ''),
+         COALESCE(c.LegalName, '') <> '',
+         COALESCE(c.OfficialAddress1, '') <> '',
+         COALESCE(c.BillingAddress1, '') <> '',
+         c.APBasis <> 0 AND c.APGLAccountID > 0,
+         c.RetainedEarningsGLAccountID > 0,
+         NOT c.CostCenters OR EXISTS (SELECT 1 FROM CostCenters cc WHERE cc.ClientID = $1 AND NOT cc.IsDeleted),
+         c.NPComplianceID > 0,
+         c.CompliancePostingCodeID > 0,
+         c.ComplianceTransactionAccountID > 0,
+         EXISTS (SELECT 1 FROM Templates tp WHERE NOT tp.IsDeleted AND tp.UsageType = 1),
+         EXISTS (SELECT 1 FROM Templates tp WHERE NOT tp.IsDeleted AND tp.UsageType = 1 AND tp.ClientID IN (0, $1)),
+         EXISTS (SELECT 1 FROM NotificationProcesses np WHERE NOT np.IsDeleted),
+         NOT EXISTS (SELECT 1 FROM NotificationProcesses np WHERE NOT np.IsDeleted AND NOT EXISTS (SELECT 1 FROM NotificationStages s WHERE s.ProcessID = np.ProcessID))
+  FROM Clients c WHERE c.ClientID = $1
+$$;
