@@ -1022,3 +1022,293 @@ LANGUAGE sql AS $$
   INSERT INTO InvoiceRecurrence (RecurrenceID, InvoiceID, AutoPaid, IsDeleted, CreatedBy) VALUES ($1, $2, coalesce($3, false), coalesce($4, false), $5)
   RETURNING InvoiceRecurrenceID
 $$;
+
+-- ===== The invoice viewer, the entry form's lists, check printing =====
+
+-- frmInvoiceViewer: the invoices with the viewer's extra columns (status, creator, insurance hold).
+DROP VIEW IF EXISTS APInvoiceViewerRow CASCADE;
+CREATE VIEW APInvoiceViewerRow AS
+  SELECT r.*, r.Amount AS InvoiceAmount, r.PaymentTypeID AS PaymentType, ''::text AS Status, ''::text AS StatusString, false AS Selected,
+    trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')) AS CreatedByName,
+    CASE WHEN r.BoardApproved THEN 1 ELSE 0 END AS BoardApproval, CASE WHEN r.MgrApproved THEN 1 ELSE 0 END AS MgrApproval,
+    coalesce(v.InsuranceExempt, false) AS InsuranceExempt, vi.InsuranceID, vi.ExpirationDate, coalesce(vi.HoldPaymentsOnExpiration, false) AS HoldPaymentsOnExpiration,
+    (coalesce(vi.HoldPaymentsOnExpiration, false) AND vi.ExpirationDate < LOCALTIMESTAMP AND NOT coalesce(v.InsuranceExempt, false)) AS InsurancePaymentHold,
+    coalesce((SELECT sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END) FROM GeneralLedger g WHERE g.AccountID = r.PaymentGLAccountID AND NOT g.IsDeleted), 0) AS BankBalance
+  FROM ap_invoicerows(NULL) r
+  LEFT JOIN Invoices i ON i.InvoiceID = r.InvoiceID LEFT JOIN Employees e ON e.EmployeeID = i.CreatedBy
+  LEFT JOIN Vendors v ON r.PayeeType = 14 AND v.VendorID = r.PayeeID
+  LEFT JOIN LATERAL (SELECT x.InsuranceID, x.ExpirationDate, x.HoldPaymentsOnExpiration FROM VendorInsurance x
+                     WHERE r.PayeeType = 14 AND x.VendorID = r.PayeeID AND NOT x.IsDeleted ORDER BY x.ExpirationDate DESC LIMIT 1) vi ON true;
+
+-- frmInvoiceViewer: "EXEC LoadReadyToPayInvoicesByUser2 <type>, <id>, <filter>, <date>, <by type>, <types>, <UserID>[, <since days>]"
+-- (type 1 with id: one association; else all; filter 15/16/17: awaiting AP, manager, board approval).
+CREATE OR REPLACE FUNCTION LoadReadyToPayInvoicesByUser2(RefType integer, RefID integer, Filter integer, InvDate timestamp, FilterByType integer,
+  FilterTypes text, UserID integer, SinceDays integer DEFAULT 0) RETURNS SETOF APInvoiceViewerRow
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM APInvoiceViewerRow r
+  WHERE NOT r.Voided AND (coalesce($2, 0) = 0 OR $1 <> 1 OR r.ClientID = $2)
+    AND (coalesce($3, 0) NOT IN (15, 16, 17) OR ($3 = 15 AND NOT r.APApproved) OR ($3 = 16 AND NOT r.MgrApproved) OR ($3 = 17 AND NOT r.BoardApproved))
+    AND (coalesce($8, 0) = 0 OR r.InvoiceDate >= LOCALTIMESTAMP - make_interval(days => $8))
+  ORDER BY r.ClientName, r.DueDate, r.InvoiceID
+$$;
+
+-- frmInvoiceViewer: "EXEC [DIAG_GetPaidInvoiceThatArentGLPosted]" / "...ByDate" @BaseDate -> paid invoices not posted to the GL.
+CREATE OR REPLACE FUNCTION DIAG_GetPaidInvoiceThatArentGLPosted() RETURNS SETOF APInvoiceRow
+LANGUAGE sql STABLE AS $$
+  SELECT r.* FROM ap_invoicerows(NULL) r WHERE NOT r.APPosted AND r.APBasis = 1 AND NOT r.Voided
+    AND EXISTS (SELECT 1 FROM LinkInvoiceToPayment k JOIN Payments p ON p.PaymentID = k.PaymentID WHERE k.InvoiceID = r.InvoiceID AND NOT k.IsDeleted AND NOT p.Voided)
+$$;
+CREATE OR REPLACE FUNCTION DIAG_GetPaidInvoiceThatArentGLPostedByDate(BaseDate timestamp) RETURNS SETOF APInvoiceRow
+LANGUAGE sql STABLE AS $$ SELECT r.* FROM DIAG_GetPaidInvoiceThatArentGLPosted() r WHERE r.InvoiceDate >= $1 $$;
+
+-- frmInvoiceViewer: "[GetInvoiceAmount]" @InvoiceID -> Amount and RemainingBalance.
+CREATE OR REPLACE FUNCTION GetInvoiceAmount(InvoiceID integer) RETURNS TABLE (Amount numeric, RemainingBalance numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT i.Amount, i.Amount - coalesce((SELECT sum(ap.Amount) FROM AppliedPaymentsAP ap JOIN Payments p ON p.PaymentID = ap.PaymentID
+                                        WHERE ap.InvoiceID = i.InvoiceID AND NOT ap.IsDeleted AND NOT p.Voided), 0)
+  FROM Invoices i WHERE i.InvoiceID = $1
+$$;
+
+-- frmInvoiceViewer: "EXEC InvoiceIsOKToPay <InvoiceID>" -> true when it can not be paid (voided, on hold or already paid).
+CREATE OR REPLACE FUNCTION InvoiceIsOKToPay(InvoiceID integer) RETURNS TABLE (Invalid boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT i.Voided OR i.OnHold OR (SELECT s.PaymentStatus FROM GetInvoicePaymentStatus(i.InvoiceID) s) >= 2 FROM Invoices i WHERE i.InvoiceID = $1
+$$;
+
+-- frmInvoiceViewer, 040, 004, frmReconciliation...: "EXEC GetAccountBalance <ClientID>, <AccountID>" -> the GL balance.
+CREATE OR REPLACE FUNCTION GetAccountBalance(ClientID integer, AccountID integer) RETURNS TABLE (Balance numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END), 0) FROM GeneralLedger g
+  WHERE g.AccountID = $2 AND (coalesce($1, 0) = 0 OR g.ClientID = $1) AND NOT g.IsDeleted
+$$;
+
+-- The association's GL accounts as the invoice entry lists read them (Budgeted: a budget line exists).
+CREATE OR REPLACE FUNCTION ap_glaccounts(ClientID integer, Kind integer) RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar,
+  AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.ClientID, a.AccountNumber, a.AccountName, a.AccountNumber || ' - ' || a.AccountName, a.AccountTypeID, false, a.IsBankLink, a.BankID
+  FROM Accounts a JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+  WHERE a.ClientID = $1 AND NOT a.IsDeleted AND NOT a.Inactive
+    AND ($2 = 0 OR ($2 = 1 AND t.AccountType ILIKE '%expense%') OR ($2 = 2 AND t.AccountType ILIKE '%income%') OR ($2 = 3 AND a.IsBankLink))
+  ORDER BY a.AccountNumber
+$$;
+
+-- frmInvoiceEntry, frmVendorCredit, frmReclassExpense: "EXEC LoadAllGLAccounts <ClientID>" / LoadExpenseGLAccounts / LoadIncomeGLAccounts.
+CREATE OR REPLACE FUNCTION LoadAllGLAccounts(ClientID integer) RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar,
+  AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_glaccounts($1, 0) $$;
+CREATE OR REPLACE FUNCTION LoadExpenseGLAccounts(ClientID integer) RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar,
+  AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_glaccounts($1, 1) $$;
+CREATE OR REPLACE FUNCTION LoadIncomeGLAccounts(ClientID integer) RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar,
+  AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_glaccounts($1, 2) $$;
+
+-- Alerts, frmReconciliation, frmPostingCode, frmVendorCredit...: "EXEC LoadChartOfAccountsShort <ClientID>".
+CREATE OR REPLACE FUNCTION LoadChartOfAccountsShort(ClientID integer) RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar,
+  AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_glaccounts($1, 0) $$;
+
+-- frmPaymentViewer: "EXEC LoadClientPaymentAccounts <ClientID>" -> the bank accounts payments come from.
+CREATE OR REPLACE FUNCTION LoadClientPaymentAccounts(ClientID integer) RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar,
+  AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_glaccounts($1, 3) $$;
+
+-- frmInvoiceEntry: "EXEC [LoadInvoicePaymentGLAccountsAI] <ClientID>, 1" -> the bank accounts an invoice is paid from.
+CREATE OR REPLACE FUNCTION LoadInvoicePaymentGLAccountsAI(ClientID integer, Active integer) RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar,
+  AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_glaccounts($1, 3) $$;
+
+-- frmAPPaymentAccounts: "[LoadAllPaymentGLAccounts]" @DivParentID -> every association's bank accounts.
+CREATE OR REPLACE FUNCTION LoadAllPaymentGLAccounts(DivParentID integer) RETURNS TABLE (ClientID integer, ClientName varchar, AccountID integer,
+  AccountNumber varchar, AccountName varchar, DisplayName text)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName, a.AccountID, a.AccountNumber, a.AccountName, a.AccountNumber || ' - ' || a.AccountName
+  FROM Accounts a JOIN Clients c ON c.ClientID = a.ClientID WHERE a.IsBankLink AND NOT a.IsDeleted ORDER BY c.ClientName, a.AccountNumber
+$$;
+
+-- frmAPPaymentAccounts: "[LoadDefaultAPAccounts]" -> each association's default payment (last payment) account.
+CREATE OR REPLACE FUNCTION LoadDefaultAPAccounts() RETURNS TABLE (ClientID integer, ClientName varchar, AccountID integer)
+LANGUAGE sql STABLE AS $$ SELECT c.ClientID, c.ClientName, c.LastPaymentGLAccountID FROM Clients c ORDER BY c.ClientName $$;
+
+-- frmAPPaymentAccounts: "EXEC [SaveDefaultAPAccount] <ClientID>, <AccountID>".
+CREATE OR REPLACE FUNCTION SaveDefaultAPAccount(ClientID integer, AccountID integer) RETURNS void
+LANGUAGE sql AS $$ UPDATE Clients SET LastPaymentGLAccountID = coalesce($2, 0) WHERE Clients.ClientID = $1 $$;
+
+-- frmInvoiceEntry, Budgeting, Employee: "EXEC LoadAssignedCostCenters <ClientID>, <EmployeeID>" -> the cost
+-- centers the employee is assigned to there (all when the employee is not assigned by cost center).
+CREATE OR REPLACE FUNCTION LoadAssignedCostCenters(ClientID integer, EmployeeID integer) RETURNS TABLE (CostCenterID integer, CostCenterNumber integer,
+  CostCenterName varchar, AssignByCostCenters boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT cc.CostCenterID, cc.CostCenterNumber, cc.CostCenterName, coalesce(e.AssignByCostCenters, false)
+  FROM CostCenters cc LEFT JOIN Employees e ON e.EmployeeID = $2
+  WHERE cc.ClientID = $1 AND NOT cc.IsDeleted
+    AND (NOT coalesce(e.AssignByCostCenters, false) OR EXISTS (SELECT 1 FROM LinkUserToCostCenter l WHERE l.CostCenterID = cc.CostCenterID AND l.EmployeeID = $2))
+  ORDER BY cc.CostCenterNumber
+$$;
+
+-- frmInvoiceEntry: "EXEC LoadVendorCodeClientLinks <VendorID>, <ClientID>" -> the vendor's account number there.
+CREATE OR REPLACE FUNCTION LoadVendorCodeClientLinks(VendorID integer, ClientID integer) RETURNS TABLE (VendorCodeID integer, VendorID integer,
+  ClientID integer, VendorCode varchar, AccountNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.VendorAssignmentID, a.VendorID, a.RefID, v.VendorCode, a.AccountNumber FROM VendorAssignments a JOIN Vendors v ON v.VendorID = a.VendorID
+  WHERE a.VendorID = $1 AND a.RefType = 1 AND a.RefID = $2
+$$;
+
+-- frmInvoiceEntry (rental remittance): "EXEC [LoadRentalAPPostingCodes] <ClientID>" -> the charge posting codes.
+CREATE OR REPLACE FUNCTION LoadRentalAPPostingCodes(ClientID integer) RETURNS SETOF PostingCodes
+LANGUAGE sql STABLE AS $$ SELECT p.* FROM PostingCodes p WHERE p.ClientID = $1 AND p.Type = 0 AND NOT p.IsDeleted ORDER BY p.PostingCode $$;
+
+-- frmInvoiceEntry (rental remittance): "EXEC [LoadRentalOwnersForAP] <ClientID>" -> the owners' accounts and their units.
+CREATE OR REPLACE FUNCTION LoadRentalOwnersForAP(ClientID integer) RETURNS TABLE (UnitAccountID integer, UnitID integer, AccountNumber varchar,
+  OwnerName varchar, Address1 varchar, UnitNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT ua.UnitAccountID, ua.UnitID, ua.AccountNumber, ap_payeename(13, ua.UnitAccountID), u.Address1, u.UnitNumber::varchar
+  FROM UnitAccounts ua JOIN Units u ON u.UnitID = ua.UnitID WHERE ua.ClientID = $1 ORDER BY ua.AccountNumber
+$$;
+
+-- Check printing, 082: "EXEC LoadClient <ClientID>" -> the association.
+CREATE OR REPLACE FUNCTION LoadClient(ClientID integer) RETURNS SETOF Clients
+LANGUAGE sql STABLE AS $$ SELECT c.* FROM Clients c WHERE c.ClientID = $1 $$;
+
+-- frmInvoiceEntry, 060: "EXEC GetEmailAddressesFromID <id>, <type>" -> EmailAddress of a vendor, contact or employee.
+CREATE OR REPLACE FUNCTION GetEmailAddressesFromID(ID integer, Type integer) RETURNS TABLE (EmailAddress varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT v.Email FROM Vendors v WHERE $2 = 14 AND v.VendorID = $1 AND coalesce(v.Email, '') <> ''
+  UNION ALL SELECT e.Email FROM Employees e WHERE $2 = 10 AND e.EmployeeID = $1 AND coalesce(e.Email, '') <> ''
+  UNION ALL SELECT c.Email1 FROM Contacts c WHERE $2 NOT IN (10, 14) AND c.ContactID = $1 AND coalesce(c.Email1, '') <> ''
+$$;
+
+-- Check printing: "EXEC GetSigners <ClientID>, <AccountID>, <amount>" -> who signs (the association's signers).
+CREATE OR REPLACE FUNCTION GetSigners(ClientID integer, AccountID integer, Amount numeric) RETURNS TABLE (FirstSignerID integer, FirstSignerType integer,
+  SecondSignerID integer, SecondSignerType integer)
+LANGUAGE sql STABLE AS $$
+  SELECT s.FirstSignerID, 10, CASE WHEN a.ThresholdAmount > 0 AND $3 >= a.ThresholdAmount THEN s.SecondSignerID ELSE 0 END, 10
+  FROM CDSettings s LEFT JOIN Accounts a ON a.AccountID = $2 ORDER BY s.CDSettingID LIMIT 1
+$$;
+
+-- Check printing, frmCentralDisbursingSettings: "[LoadSigners]" @ClientID -> the people who may sign (employees).
+CREATE OR REPLACE FUNCTION LoadSigners(ClientID integer) RETURNS TABLE (SignerID integer, SignerType integer, Signer text, UnitNumber varchar,
+  Address1 varchar, Address2 varchar, City varchar, State varchar, Zip varchar, Country varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT e.EmployeeID, 10, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')), NULL::varchar, NULL::varchar, NULL::varchar,
+    NULL::varchar, NULL::varchar, NULL::varchar, NULL::varchar
+  FROM Employees e WHERE NOT e.IsDeleted ORDER BY e.LastName, e.FirstName
+$$;
+
+-- Check printing: "EXEC CreatePaymentImage <void 0|1>, <PaymentID>, <page>" records the printed page.
+CREATE OR REPLACE FUNCTION CreatePaymentImage(IsVoid integer, PaymentID integer, PageNumber integer) RETURNS TABLE (PaymentImageID integer)
+LANGUAGE sql AS $$ INSERT INTO PaymentImages (PaymentID, PageNumber, IsVoid) VALUES ($2, $3, coalesce($1, 0) <> 0) RETURNING PaymentImageID $$;
+
+-- Payment viewer, frmViewPayment, 060: "EXEC GetCheckImages <PaymentID>" -> the payment's page images.
+CREATE OR REPLACE FUNCTION GetCheckImages(PaymentID integer) RETURNS SETOF PaymentImages
+LANGUAGE sql STABLE AS $$ SELECT i.* FROM PaymentImages i WHERE i.PaymentID = $1 ORDER BY i.PageNumber, i.PaymentImageID $$;
+
+-- frmPaymentViewerDetails, frmGLViewer: "EXEC GetPaymentArgsFromGLTransactionID <id>" -> BankAccountNumber, CheckNumber, Amount.
+CREATE OR REPLACE FUNCTION GetPaymentArgsFromGLTransactionID(GLTransactionID integer) RETURNS TABLE (PaymentID integer, BankAccountNumber varchar,
+  CheckNumber varchar, Amount numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT p.PaymentID, a.BankAccountNumber, p.CheckNumber::varchar, p.Amount FROM Payments p LEFT JOIN Accounts a ON a.AccountID = p.PaymentGLAccountID
+  WHERE p.GLTransactionID = $1 AND NOT p.IsDeleted
+$$;
+
+-- frmPaymentViewerDetails, frmViewPayment: "ELMENIA_GetPaymentInfo" @PaymentID -> the bank's record of the payment.
+CREATE OR REPLACE FUNCTION ELMENIA_GetPaymentInfo(PaymentID integer) RETURNS TABLE (BankAccountNumber varchar, CheckNumber varchar, PostedDate timestamp,
+  TransactionAmount numeric, TraceNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.BankAccountNumber, p.CheckNumber::varchar, p.PaymentDate, p.Amount, NULL::varchar
+  FROM Payments p LEFT JOIN Accounts a ON a.AccountID = p.PaymentGLAccountID WHERE p.PaymentID = $1
+$$;
+
+-- frmPaymentViewer, frmCDPaymentViewer: "EXEC LoadPaymentsForXML '<PaymentIDs>'" -> those payments (a comma list).
+CREATE OR REPLACE FUNCTION LoadPaymentsForXML(PaymentIDs text) RETURNS SETOF APPaymentRow
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ap_paymentrows(NULL, NULL) p WHERE p.PaymentID::text = ANY (string_to_array(replace(coalesce($1, ''), ' ', ''), ','))
+$$;
+
+-- Payment.Void, Invoice.Void: "EXEC WriteLog <RefType>, <RefID>, <action>, <UserID>, <description>".
+CREATE OR REPLACE FUNCTION WriteLog(RefType integer, RefID integer, Action text, UserID integer, Description text) RETURNS void
+LANGUAGE sql AS $$ INSERT INTO APLog (RefType, RefID, Action, UserID, Description) VALUES ($1, $2, $3, $4, $5) $$;
+
+-- frmNote, frmVendorNotes: "EXEC LoadNoteCategories <NoteType>" / "EXEC SaveNoteCategory <NoteType>, <name>".
+CREATE OR REPLACE FUNCTION LoadNoteCategories(NoteType integer) RETURNS TABLE (CategoryID integer, CategoryName varchar)
+LANGUAGE sql STABLE AS $$ SELECT c.CategoryID, c.CategoryName FROM NoteCategories c WHERE c.NoteType = $1 AND NOT c.IsDeleted ORDER BY c.CategoryName $$;
+CREATE OR REPLACE FUNCTION SaveNoteCategory(NoteType integer, CategoryName text) RETURNS TABLE (NewID integer)
+LANGUAGE sql AS $$ INSERT INTO NoteCategories (NoteType, CategoryName) VALUES ($1, $2) RETURNING CategoryID $$;
+
+-- EllelorIntegration: "EXEC [GetNextEllelorAcctNum] <VendorID>" -> the next account number for the vendor.
+CREATE OR REPLACE FUNCTION GetNextEllelorAcctNum(VendorID integer) RETURNS TABLE (AcctNum integer)
+LANGUAGE sql STABLE AS $$ SELECT (count(*) + 1)::integer FROM VendorAssignments a WHERE a.VendorID = $1 $$;
+
+-- frmPosPayBatches: "EXEC LoadPositivePayBatches" -> the positive pay batches (payments grouped by batch).
+CREATE OR REPLACE FUNCTION LoadPositivePayBatches() RETURNS TABLE (BatchID integer, PaymentCount integer, Amount numeric, FirstPaymentDate timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT p.PositivePayBatchID, count(*)::integer, sum(p.Amount), min(p.PaymentDate) FROM Payments p
+  WHERE p.PositivePayBatchID > 0 AND NOT p.IsDeleted GROUP BY p.PositivePayBatchID ORDER BY 1 DESC
+$$;
+
+-- FrmManageInsuranceTypes: "[SaveInsuranceType]" @ID, @Name -> the type's ID; "RemoveInsuranceType" @DelID, @NewID
+-- moves the policies of one type to another and drops it.
+CREATE OR REPLACE FUNCTION SaveInsuranceType(ID integer, Name text) RETURNS TABLE (NewID integer)
+LANGUAGE plpgsql AS $$
+DECLARE id_ integer := $1;
+BEGIN
+  IF coalesce(id_, 0) <= 0 THEN INSERT INTO InsuranceTypes (InsuranceType) VALUES ($2) RETURNING InsuranceTypeID INTO id_;
+  ELSE UPDATE InsuranceTypes SET InsuranceType = $2 WHERE InsuranceTypeID = id_; END IF;
+  RETURN QUERY SELECT id_;
+END $$;
+CREATE OR REPLACE FUNCTION RemoveInsuranceType(DelID integer, NewID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE VendorInsurance SET Type = coalesce($2, 0) WHERE Type = $1;
+  UPDATE InsuranceTypes SET IsDeleted = true WHERE InsuranceTypeID = $1;
+$$;
+
+-- frmVendors: "[UpgradePayeeToVendor]" @VendorID, @PayeeID, @UserID: the other payee's invoices and payments move to the vendor.
+CREATE OR REPLACE FUNCTION UpgradePayeeToVendor(VendorID integer, PayeeID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Invoices SET PayeeType = 14, PayeeID = $1 WHERE PayeeType = 402 AND Invoices.PayeeID = $2;
+  UPDATE Payments SET PayeeType = 14, PayeeID = $1 WHERE PayeeType = 402 AND Payments.PayeeID = $2;
+  UPDATE OtherPayees SET IsDeleted = true WHERE OtherPayees.PayeeID = $2;
+$$;
+
+-- Payment (rental remittance): "[SaveRentalTransactionLink]" @ARTransactionID, @InvoiceID, @LineItemID.
+CREATE OR REPLACE FUNCTION SaveRentalTransactionLink(ARTransactionID integer, InvoiceID integer, LineItemID integer) RETURNS void
+LANGUAGE sql AS $$ UPDATE ARTransactions SET RefundInvoiceID = $2 WHERE ARTransactions.ARTransactionID = $1 $$;
+
+-- Payment (rental remittance): "[GetRentalAPChargeItemInfo]" @ClientID, @UnitAccountID, @UnitID, @PostingCodeID -> the charge's accounts.
+CREATE OR REPLACE FUNCTION GetRentalAPChargeItemInfo(ClientID integer, UnitAccountID integer, UnitID integer, PostingCodeID integer) RETURNS TABLE (
+  PostingCodeID integer, TAcctID integer, DebitGLAcctID integer, CreditGLAcctID integer, CostCenterID integer, Description varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT p.PostingCodeID, coalesce((SELECT l.TAcctID FROM LinkClientToTransactionAccount l WHERE l.ClientID = $1 AND l.IsDefault LIMIT 1), 0),
+    p.DebitGLAcctID, p.CreditGLAcctID, p.CostCenterID, p.LineItemDescription
+  FROM PostingCodes p WHERE p.PostingCodeID = $4
+$$;
+
+-- Payment: "[MCB_GetPaymentTransactionInfo]" @InvoiceID -> the transaction account and cost center of the invoice's line.
+CREATE OR REPLACE FUNCTION MCB_GetPaymentTransactionInfo(InvoiceID integer) RETURNS TABLE (TAcctID integer, ILICostCenterID integer, PostingCodeID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT 0, l.CostCenterID, l.PostingCodeID FROM InvoiceLineItems l WHERE l.InvoiceID = $1 AND NOT l.IsDeleted ORDER BY l.LineItemID LIMIT 1
+$$;
+
+-- frmViewMCInvoices: "EXEC LoadMCInvoices <ProblemID>, <ClientID>" -> the association's invoices from the maintenance company.
+CREATE OR REPLACE FUNCTION LoadMCInvoices(ProblemID integer, ClientID integer) RETURNS SETOF APInvoiceRow
+LANGUAGE sql STABLE AS $$ SELECT r.* FROM ap_invoicerows(NULL) r WHERE r.ClientID = $2 AND NOT r.Voided ORDER BY r.InvoiceDate DESC $$;
+
+-- frmRemitFundsForRentalOwners: "[LoadRentalGroupRemittanceItemsByDate]" @ClientID, @GroupID, @EndDate -> the
+-- owners' balances to remit (what their accounts hold up to the date).
+CREATE OR REPLACE FUNCTION LoadRentalGroupRemittanceItemsByDate(ClientID integer, GroupID integer, EndDate timestamp) RETURNS TABLE (UnitAccountID integer,
+  UnitID integer, AccountNumber varchar, OwnerName varchar, Amount numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT ua.UnitAccountID, ua.UnitID, ua.AccountNumber, ap_payeename(13, ua.UnitAccountID), coalesce(sum(a.Amount), 0)
+  FROM UnitAccounts ua LEFT JOIN ARTransactions a ON a.UnitAccountID = ua.UnitAccountID AND a.PostingDate <= $3 AND NOT a.IsDeleted
+  WHERE ua.ClientID = $1 AND (coalesce($2, 0) = 0 OR ua.GroupID = $2)
+  GROUP BY ua.UnitAccountID, ua.UnitID, ua.AccountNumber ORDER BY ua.AccountNumber
+$$;
+
+-- frmSelectInvoicesOptions (vendor report): "LoadVendorPaymentAndInvoiceReport2" @PayeeType, @PayeeID, @Clients,
+-- @DateRange, @OrderBy, @ShowLineItemDetail, @UserID -> the payee's invoices (the text filters are the caller's display options).
+CREATE OR REPLACE FUNCTION LoadVendorPaymentAndInvoiceReport2(PayeeType integer, PayeeID integer, Clients text, DateRange text, OrderBy text,
+  ShowLineItemDetail boolean, UserID integer) RETURNS SETOF APInvoiceRow
+LANGUAGE sql STABLE AS $$
+  SELECT r.* FROM ap_invoicerows(NULL) r WHERE r.PayeeType = $1 AND (coalesce($2, 0) = 0 OR r.PayeeID = $2) ORDER BY r.PayeeName, r.InvoiceDate
+$$;

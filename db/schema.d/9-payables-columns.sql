@@ -192,3 +192,52 @@ ALTER TABLE VendorCreditApplications ADD COLUMN IF NOT EXISTS CreatedBy integer;
 ALTER TABLE VendorCreditApplications ADD COLUMN IF NOT EXISTS ModifiedBy integer;
 ALTER TABLE VendorCreditApplications ADD COLUMN IF NOT EXISTS LastModified timestamp;
 ALTER TABLE VendorCreditApplications ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+-- Central disbursing's settings (one row: the disbursing company on its checks) and the links of
+-- central disbursing payments to the association invoices they pay (SaveCDSettings, SaveCDPaymentLink).
+CREATE TABLE IF NOT EXISTS CDSettings (CDSettingID serial PRIMARY KEY);
+ALTER TABLE CDSettings ADD COLUMN IF NOT EXISTS CheckName varchar(100);
+ALTER TABLE CDSettings ADD COLUMN IF NOT EXISTS Address1 varchar(100);
+ALTER TABLE CDSettings ADD COLUMN IF NOT EXISTS Address2 varchar(100);
+ALTER TABLE CDSettings ADD COLUMN IF NOT EXISTS City varchar(50);
+ALTER TABLE CDSettings ADD COLUMN IF NOT EXISTS State varchar(20);
+ALTER TABLE CDSettings ADD COLUMN IF NOT EXISTS Zip varchar(20);
+ALTER TABLE CDSettings ADD COLUMN IF NOT EXISTS Country varchar(50);
+ALTER TABLE CDSettings ADD COLUMN IF NOT EXISTS UseDefaultCheckSettings boolean NOT NULL DEFAULT true;
+ALTER TABLE CDSettings ADD COLUMN IF NOT EXISTS CheckSettingID integer NOT NULL DEFAULT 0;
+ALTER TABLE CDSettings ADD COLUMN IF NOT EXISTS TaxIDNumber varchar(50);
+ALTER TABLE CDSettings ADD COLUMN IF NOT EXISTS StateTaxID varchar(50);
+ALTER TABLE CDSettings ADD COLUMN IF NOT EXISTS PhoneNumber varchar(30);
+ALTER TABLE CDSettings ADD COLUMN IF NOT EXISTS FirstSignerID integer NOT NULL DEFAULT 0;
+ALTER TABLE CDSettings ADD COLUMN IF NOT EXISTS SecondSignerID integer NOT NULL DEFAULT 0;
+ALTER TABLE CDSettings ADD COLUMN IF NOT EXISTS ModifiedBy integer;
+
+CREATE TABLE IF NOT EXISTS CDPaymentLinks (ID serial PRIMARY KEY);
+ALTER TABLE CDPaymentLinks ADD COLUMN IF NOT EXISTS CDPaymentID integer NOT NULL DEFAULT 0;
+ALTER TABLE CDPaymentLinks ADD COLUMN IF NOT EXISTS OriginalPaymentID integer NOT NULL DEFAULT 0;
+ALTER TABLE CDPaymentLinks ADD COLUMN IF NOT EXISTS CDInvoiceID integer NOT NULL DEFAULT 0;
+ALTER TABLE CDPaymentLinks ADD COLUMN IF NOT EXISTS CreatedBy integer;
+ALTER TABLE CDPaymentLinks ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+-- A vendor's (or other payee's) account number at an association (SaveCDVendorLinks).
+ALTER TABLE VendorAssignments ADD COLUMN IF NOT EXISTS OtherPayeeID integer NOT NULL DEFAULT 0;
+-- The payment log (WriteLog) and the association's default AP account (SaveDefaultAPAccount).
+CREATE TABLE IF NOT EXISTS APLog (LogID serial PRIMARY KEY);
+ALTER TABLE APLog ADD COLUMN IF NOT EXISTS RefType integer NOT NULL DEFAULT 0;
+ALTER TABLE APLog ADD COLUMN IF NOT EXISTS RefID integer NOT NULL DEFAULT 0;
+ALTER TABLE APLog ADD COLUMN IF NOT EXISTS Action varchar(100);
+ALTER TABLE APLog ADD COLUMN IF NOT EXISTS UserID integer;
+ALTER TABLE APLog ADD COLUMN IF NOT EXISTS Description text;
+ALTER TABLE APLog ADD COLUMN IF NOT EXISTS LogDate timestamp DEFAULT LOCALTIMESTAMP;
+-- Check images of a payment's pages (CreatePaymentImage, GetCheckImages).
+CREATE TABLE IF NOT EXISTS PaymentImages (PaymentImageID serial PRIMARY KEY);
+ALTER TABLE PaymentImages ADD COLUMN IF NOT EXISTS PaymentID integer NOT NULL DEFAULT 0;
+ALTER TABLE PaymentImages ADD COLUMN IF NOT EXISTS PageNumber integer NOT NULL DEFAULT 0;
+ALTER TABLE PaymentImages ADD COLUMN IF NOT EXISTS IsVoid boolean NOT NULL DEFAULT false;
+ALTER TABLE PaymentImages ADD COLUMN IF NOT EXISTS Image bytea;
+ALTER TABLE PaymentImages ADD COLUMN IF NOT EXISTS DateCreated timestamp DEFAULT LOCALTIMESTAMP;
+-- Note categories of a note type (LoadNoteCategories, SaveNoteCategory).
+CREATE TABLE IF NOT EXISTS NoteCategories (CategoryID serial PRIMARY KEY);
+ALTER TABLE NoteCategories ADD COLUMN IF NOT EXISTS NoteType integer NOT NULL DEFAULT 0;
+ALTER TABLE NoteCategories ADD COLUMN IF NOT EXISTS CategoryName varchar(100);
+ALTER TABLE NoteCategories ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
