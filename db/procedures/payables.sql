@@ -1312,3 +1312,119 @@ CREATE OR REPLACE FUNCTION LoadVendorPaymentAndInvoiceReport2(PayeeType integer,
 LANGUAGE sql STABLE AS $$
   SELECT r.* FROM ap_invoicerows(NULL) r WHERE r.PayeeType = $1 AND (coalesce($2, 0) = 0 OR r.PayeeID = $2) ORDER BY r.PayeeName, r.InvoiceDate
 $$;
+
+-- ===== Central disbursing =====
+
+-- CDSettings.Load: "EXEC [LoadCDSettings]" -> the disbursing company's check settings.
+CREATE OR REPLACE FUNCTION LoadCDSettings() RETURNS SETOF CDSettings
+LANGUAGE sql STABLE AS $$ SELECT s.* FROM CDSettings s ORDER BY s.CDSettingID LIMIT 1 $$;
+
+-- CDSettings.Save: "[SaveCDSettings]" @Address1, @Address2, @City, @State, @Zip, @Checkname, @Country,
+-- @UseDefaultCheckLayout, @CheckLayoutID, @TaxIDNumber, @StateTaxID, @PhoneNumber, @FirstSignerID, @SecondSignerID, @UserID.
+CREATE OR REPLACE FUNCTION SaveCDSettings(Address1 text, Address2 text, City text, State text, Zip text, CheckName text, Country text,
+  UseDefaultCheckLayout boolean, CheckLayoutID integer, TaxIDNumber text, StateTaxID text, PhoneNumber text, FirstSignerID integer,
+  SecondSignerID integer, UserID integer) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF NOT EXISTS (SELECT 1 FROM CDSettings) THEN INSERT INTO CDSettings DEFAULT VALUES; END IF;
+  UPDATE CDSettings SET Address1 = $1, Address2 = $2, City = $3, State = $4, Zip = $5, CheckName = $6, Country = $7,
+    UseDefaultCheckSettings = coalesce($8, true), CheckSettingID = coalesce($9, 0), TaxIDNumber = $10, StateTaxID = $11, PhoneNumber = $12,
+    FirstSignerID = coalesce($13, 0), SecondSignerID = coalesce($14, 0), ModifiedBy = $15;
+END $$;
+
+-- frmCentralDisbursing: "EXEC [LoadCDChartOfAccounts]" -> the management company's own accounts (ClientID 0) with
+-- their type, sign and balance (sysID: the account's ID).
+CREATE OR REPLACE FUNCTION LoadCDChartOfAccounts() RETURNS TABLE (AccountID integer, sysID integer, ClientID integer, AccountNumber varchar,
+  AccountName varchar, AccountTypeID integer, AccountType varchar, DebitPositive boolean, IsBankLink boolean, BankID integer, BankAccountNumber varchar,
+  Balance numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.AccountID, a.ClientID, a.AccountNumber, a.AccountName, a.AccountTypeID, t.AccountType, coalesce(t.DebitPositive, true),
+    a.IsBankLink, a.BankID, a.BankAccountNumber,
+    coalesce((SELECT sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END) FROM GeneralLedger g WHERE g.AccountID = a.AccountID AND NOT g.IsDeleted), 0)
+  FROM Accounts a LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID WHERE a.ClientID = 0 AND NOT a.IsDeleted ORDER BY a.AccountNumber
+$$;
+
+-- frmCentralDisbursing: the payments waiting for disbursing (not printed, not voided).
+CREATE OR REPLACE FUNCTION LoadPendingCDTransactions() RETURNS SETOF APPaymentRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_paymentrows(NULL, NULL) p WHERE NOT p.Printed AND NOT p.Voided ORDER BY p.PaymentDate, p.PaymentID $$;
+CREATE OR REPLACE FUNCTION LoadPendingCDPayments() RETURNS SETOF APPaymentRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_paymentrows(NULL, NULL) p WHERE NOT p.Printed AND NOT p.Voided ORDER BY p.PayeeName, p.PaymentID $$;
+
+-- frmCentralDisbursing: what each waiting payment pays (its applied lines).
+CREATE OR REPLACE FUNCTION LoadPendingCDTransactionDetails() RETURNS TABLE (ID integer, PaymentID integer, InvoiceID integer, InvoiceNumber varchar,
+  LineItemID integer, AccountID integer, AccountName text, CostCenterID integer, CostCenterName varchar, Description varchar, Amount numeric, Applied numeric,
+  Balance numeric, VendorCode varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT d.* FROM Payments p, LATERAL LoadPaymentDetails(p.PaymentID) d WHERE NOT p.Printed AND NOT p.Voided AND NOT p.IsDeleted
+$$;
+CREATE OR REPLACE FUNCTION LoadPendingCDPaymentDetails() RETURNS TABLE (ID integer, PaymentID integer, InvoiceID integer, InvoiceNumber varchar,
+  LineItemID integer, AccountID integer, AccountName text, CostCenterID integer, CostCenterName varchar, Description varchar, Amount numeric, Applied numeric,
+  Balance numeric, VendorCode varchar)
+LANGUAGE sql STABLE AS $$ SELECT * FROM LoadPendingCDTransactionDetails() $$;
+
+-- frmCDPaymentViewer: "EXEC [LoadAllCDPaymentsAP] <all dates>, <start>, <end>, <UserID>" -> the payments in the range.
+CREATE OR REPLACE FUNCTION LoadAllCDPaymentsAP(AllDates integer, StartDate timestamp, EndDate timestamp, UserID integer) RETURNS SETOF APPaymentRow
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ap_paymentrows(NULL, NULL) p WHERE coalesce($1, 0) <> 0 OR p.PaymentDate BETWEEN $2 AND $3 ORDER BY p.PaymentDate DESC, p.PaymentID DESC
+$$;
+
+-- frmCentralDisbursing, 060: "[SaveCDPaymentLink]" @ID, @CDPaymentID, @OriginalPaymentID, @IsDeleted, @UserID
+-- links the disbursing payment to the association payment it stands for -> NewID.
+CREATE OR REPLACE FUNCTION SaveCDPaymentLink(ID integer, CDPaymentID integer, OriginalPaymentID integer, IsDeleted boolean, UserID integer)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE id_ integer := $1;
+BEGIN
+  IF coalesce(id_, 0) <= 0 THEN INSERT INTO CDPaymentLinks (CreatedBy) VALUES ($5) RETURNING CDPaymentLinks.ID INTO id_; END IF;
+  UPDATE CDPaymentLinks l SET CDPaymentID = coalesce($2, 0), OriginalPaymentID = coalesce($3, 0), IsDeleted = coalesce($4, false) WHERE l.ID = id_;
+  RETURN QUERY SELECT id_;
+END $$;
+
+-- frmCentralDisbursing: "[UpdateCDInvoice]" @CDInvoiceID, @UserID: the disbursing invoice is paid (ready to pay, posted).
+CREATE OR REPLACE FUNCTION UpdateCDInvoice(CDInvoiceID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$ UPDATE Invoices SET ReadyToPay = true, ReadyToPayDate = coalesce(ReadyToPayDate, LOCALTIMESTAMP), ModifiedBy = $2, LastModified = LOCALTIMESTAMP WHERE InvoiceID = $1 $$;
+
+-- frmCentralDisbursing: "[RollBackCDInvoice]" @CDInvoiceID, @UserID: a disbursing invoice that failed is voided with its links.
+CREATE OR REPLACE FUNCTION RollBackCDInvoice(CDInvoiceID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Invoices SET Voided = true, VoidDate = LOCALTIMESTAMP, ModifiedBy = $2, LastModified = LOCALTIMESTAMP WHERE InvoiceID = $1;
+  UPDATE CDPaymentLinks SET IsDeleted = true WHERE CDInvoiceID = $1;
+$$;
+
+-- frmCentralDisbursing: "[VoidCDPayment]" @PaymentID, @VoidGLTransactionID, @UserID.
+CREATE OR REPLACE FUNCTION VoidCDPayment(PaymentID integer, VoidGLTransactionID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Payments SET Voided = true, VoidDate = LOCALTIMESTAMP, VoidGLTransactionID = coalesce($2, 0), ModifiedBy = $3, LastModified = LOCALTIMESTAMP WHERE Payments.PaymentID = $1;
+  UPDATE CDPaymentLinks SET IsDeleted = true WHERE CDPaymentID = $1;
+$$;
+
+-- frmCDReports: "EXEC [LoadCDReports] <start>, <end>" -> CDReportID, CDReportDate; frmCentralDisbursing: "[SaveCDReport]" @CDReportHTML, @CDReportDate.
+CREATE OR REPLACE FUNCTION LoadCDReports(StartDate timestamp, EndDate timestamp) RETURNS TABLE (CDReportID integer, CDReportDate timestamp)
+LANGUAGE sql STABLE AS $$ SELECT r.CDReportID, r.CDReportDate FROM CDReports r WHERE r.CDReportDate BETWEEN $1 AND $2 ORDER BY r.CDReportDate DESC $$;
+CREATE OR REPLACE FUNCTION SaveCDReport(CDReportHTML text, CDReportDate timestamp) RETURNS TABLE (NewID integer)
+LANGUAGE sql AS $$ INSERT INTO CDReports (CDReportHTML, CDReportDate) VALUES ($1, coalesce($2, LOCALTIMESTAMP)) RETURNING CDReportID $$;
+
+-- frmCDVendorClientAccountNumbers: "EXEC [LoadAllCDClients]" -> the associations; "EXEC [LoadCDVendorLinks]" ->
+-- the vendors' account numbers at each; "EXEC [SaveCDVendorLinks] <VendorID>, <OPID>, <ClientID>, <number>".
+CREATE OR REPLACE FUNCTION LoadAllCDClients() RETURNS TABLE (ClientID integer, ClientName varchar)
+LANGUAGE sql STABLE AS $$ SELECT c.ClientID, c.ClientName FROM Clients c ORDER BY c.ClientName $$;
+CREATE OR REPLACE FUNCTION LoadCDVendorLinks() RETURNS TABLE (VendorID integer, OPID integer, ClientID integer, AccountNumber varchar, CompanyName varchar, ClientName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.VendorID, a.OtherPayeeID, a.RefID, a.AccountNumber, v.CompanyName, c.ClientName
+  FROM VendorAssignments a LEFT JOIN Vendors v ON v.VendorID = a.VendorID LEFT JOIN Clients c ON c.ClientID = a.RefID
+  WHERE a.RefType = 1 AND coalesce(a.AccountNumber, '') <> '' ORDER BY c.ClientName, v.CompanyName
+$$;
+CREATE OR REPLACE FUNCTION SaveCDVendorLinks(VendorID integer, OPID integer, ClientID integer, AccountNumber text) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE VendorAssignments a SET AccountNumber = $4 WHERE a.VendorID = coalesce($1, 0) AND a.OtherPayeeID = coalesce($2, 0) AND a.RefType = 1 AND a.RefID = $3;
+  IF NOT FOUND THEN
+    INSERT INTO VendorAssignments (VendorID, OtherPayeeID, RefType, RefID, AccountNumber) VALUES (coalesce($1, 0), coalesce($2, 0), 1, $3, $4);
+  END IF;
+END $$;
+
+-- cdacha: "[LoadCDACHBankAccount]" -> the disbursing company's ACH bank account (its tax ID with the first bank account).
+CREATE OR REPLACE FUNCTION LoadCDACHBankAccount() RETURNS TABLE (AccountID integer, BankAccountNumber varchar, RoutingNumber varchar, BankName varchar, TaxIDNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.BankAccountNumber, b.RoutingNumber, b.Name, (SELECT s.TaxIDNumber FROM CDSettings s ORDER BY s.CDSettingID LIMIT 1)
+  FROM Accounts a LEFT JOIN Banks b ON b.BankID = a.BankID WHERE a.ClientID = 0 AND a.IsBankLink AND NOT a.IsDeleted ORDER BY a.AccountID LIMIT 1
+$$;
