@@ -972,10 +972,6 @@ LANGUAGE sql STABLE AS $$
   ORDER BY r.RecurringDescription
 $$;
 
--- 060: "GetRecurringInvoices" @ClientID -> the association's memorized invoices.
-CREATE OR REPLACE FUNCTION GetRecurringInvoices(ClientID integer) RETURNS SETOF APInvoiceRow
-LANGUAGE sql STABLE AS $$ SELECT r.* FROM ap_invoicerows(NULL) r WHERE r.Recurring AND NOT r.Voided AND (coalesce($1, 0) = 0 OR r.ClientID = $1) $$;
-
 -- 060: "[GetRecurrenceByInvoiceID]" @InvoiceID -> the invoice's schedule.
 CREATE OR REPLACE FUNCTION GetRecurrenceByInvoiceID(InvoiceID integer) RETURNS TABLE (InvoiceID integer, Recurring boolean, UsePrevAmounts boolean,
   RecInvCategoryID integer, SchFrequency integer, SchStartDate timestamp, SchEndType integer, SchEndDate timestamp, RecurringDescription varchar)
@@ -1428,3 +1424,299 @@ LANGUAGE sql STABLE AS $$
   SELECT a.AccountID, a.BankAccountNumber, b.RoutingNumber, b.Name, (SELECT s.TaxIDNumber FROM CDSettings s ORDER BY s.CDSettingID LIMIT 1)
   FROM Accounts a LEFT JOIN Banks b ON b.BankID = a.BankID WHERE a.ClientID = 0 AND a.IsBankLink AND NOT a.IsDeleted ORDER BY a.AccountID LIMIT 1
 $$;
+
+-- ===== The new AP process (060 APData, 092, 082, 077) =====
+
+-- 060: "[LoadAPProcess]" @RefType, @RefID, @UserID -> the processes (for a client: the one it is linked to).
+CREATE OR REPLACE FUNCTION LoadAPProcess(RefType integer, RefID integer, UserID integer) RETURNS TABLE (ProcessID integer, ProcessName varchar,
+  IsDefault boolean, IsCurrent boolean, ParentID integer, ClientID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT p.ProcessID, p.ProcessName, p.IsDefault, p.IsCurrent, p.ParentID, l.ClientID FROM APProcesses p
+  LEFT JOIN APClientLinks l ON l.ProcessID = p.ProcessID AND NOT l.IsDeleted
+  WHERE NOT p.IsDeleted AND (coalesce($2, 0) = 0 OR $1 <> 1 OR l.ClientID = $2 OR (p.IsDefault AND NOT EXISTS (SELECT 1 FROM APClientLinks x WHERE x.ClientID = $2 AND NOT x.IsDeleted)))
+  ORDER BY p.ProcessName
+$$;
+-- 060: "[LoadAPWorkflowByInvoiceAndClient]" @in_InvoiceID, @in_ClientID -> the invoice's process (else the client's).
+CREATE OR REPLACE FUNCTION LoadAPWorkflowByInvoiceAndClient(InvoiceID integer, ClientID integer) RETURNS TABLE (ProcessID integer, ProcessName varchar,
+  IsDefault boolean, IsCurrent boolean, ParentID integer, ClientID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM LoadAPProcess(1, $2, 0) p WHERE p.ProcessID = coalesce(NULLIF((SELECT i.ProcessID FROM Invoices i WHERE i.InvoiceID = $1), 0), p.ProcessID) LIMIT 1
+$$;
+-- 060: "[GetClientsbyProcessID]" @ProcessID, @UserID -> the associations using it.
+CREATE OR REPLACE FUNCTION GetClientsbyProcessID(ProcessID integer, UserID integer) RETURNS TABLE (ClientID integer, ClientName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName FROM APClientLinks l JOIN Clients c ON c.ClientID = l.ClientID WHERE l.ProcessID = $1 AND NOT l.IsDeleted ORDER BY c.ClientName
+$$;
+-- 060: "[SaveAPProcess]" @ProcessID, @ProcessName, @IsDefault, @IsCurrent, @ParentID, @IsDeleted, @UserID -> NewID.
+CREATE OR REPLACE FUNCTION SaveAPProcess(ProcessID integer, ProcessName text, IsDefault boolean, IsCurrent boolean, ParentID integer, IsDeleted boolean, UserID integer)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE id_ integer := $1;
+BEGIN
+  IF coalesce(id_, 0) <= 0 THEN INSERT INTO APProcesses (CreatedBy) VALUES ($7) RETURNING APProcesses.ProcessID INTO id_; END IF;
+  UPDATE APProcesses p SET ProcessName = $2, IsDefault = coalesce($3, false), IsCurrent = coalesce($4, true), ParentID = coalesce($5, 0), IsDeleted = coalesce($6, false)
+  WHERE p.ProcessID = id_;
+  RETURN QUERY SELECT id_;
+END $$;
+-- 060: "[SaveAPClientLink]" @ProcessID, @ClientID, @IsDeleted, @UserID: the association uses the process.
+CREATE OR REPLACE FUNCTION SaveAPClientLink(ProcessID integer, ClientID integer, IsDeleted boolean, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE APClientLinks SET IsDeleted = true WHERE APClientLinks.ClientID = $2;
+  INSERT INTO APClientLinks (ProcessID, ClientID) SELECT $1, $2 WHERE NOT coalesce($3, false);
+$$;
+-- 060: "[LoadProcessStagesFromProcessID]" @ProcessID, "[LoadProcessStageFromID]" @StageID -> stages.
+CREATE OR REPLACE FUNCTION LoadProcessStagesFromProcessID(ProcessID integer) RETURNS SETOF ProcessStages
+LANGUAGE sql STABLE AS $$ SELECT s.* FROM ProcessStages s WHERE s.ProcessID = $1 AND NOT s.IsDeleted ORDER BY s.ApprovalOrder, s.StageID $$;
+CREATE OR REPLACE FUNCTION LoadProcessStageFromID(StageID integer) RETURNS SETOF ProcessStages
+LANGUAGE sql STABLE AS $$ SELECT s.* FROM ProcessStages s WHERE s.StageID = $1 $$;
+-- 060: "[SaveProcessStage]" with the stage's values -> NewID.
+CREATE OR REPLACE FUNCTION SaveProcessStage(StageID integer, ProcessID integer, StageName text, StageType smallint, IsRestricted boolean, ApprovalCount smallint,
+  ApprovalOrder smallint, RequirePrevious boolean, Active boolean, IsDeleted boolean, UserID integer) RETURNS TABLE (NewID integer)
+LANGUAGE plpgsql AS $$
+DECLARE id_ integer := $1;
+BEGIN
+  IF coalesce(id_, 0) <= 0 THEN INSERT INTO ProcessStages (ProcessID) VALUES ($2) RETURNING ProcessStages.StageID INTO id_; END IF;
+  UPDATE ProcessStages s SET ProcessID = $2, StageName = $3, StageType = coalesce($4, 0), IsRestricted = coalesce($5, false), ApprovalCount = coalesce($6, 0),
+    ApprovalOrder = coalesce($7, 0), RequirePrevious = coalesce($8, false), Active = coalesce($9, true), IsDeleted = coalesce($10, false) WHERE s.StageID = id_;
+  RETURN QUERY SELECT id_;
+END $$;
+-- 060: "[LoadAdvancedSetupfromStageID]" @StageID, @ClientID; "[SaveAdvancedSetup]" -> NewID.
+CREATE OR REPLACE FUNCTION LoadAdvancedSetupfromStageID(StageID integer, ClientID integer) RETURNS SETOF AdvancedSetups
+LANGUAGE sql STABLE AS $$ SELECT a.* FROM AdvancedSetups a WHERE a.StageID = $1 AND (coalesce($2, 0) = 0 OR a.ClientID = $2) AND NOT a.IsDeleted $$;
+CREATE OR REPLACE FUNCTION SaveAdvancedSetup(SetupID integer, StageID integer, ClientID integer, Amount numeric, AccountID integer, IsDeleted boolean, UserID integer)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE id_ integer := $1;
+BEGIN
+  IF coalesce(id_, 0) <= 0 THEN INSERT INTO AdvancedSetups (StageID) VALUES ($2) RETURNING AdvancedSetups.SetupID INTO id_; END IF;
+  UPDATE AdvancedSetups a SET StageID = $2, ClientID = coalesce($3, 0), Amount = coalesce($4, 0), AccountID = coalesce($5, 0), IsDeleted = coalesce($6, false)
+  WHERE a.SetupID = id_;
+  RETURN QUERY SELECT id_;
+END $$;
+-- 060: "[LoadAPAdditionalOptions]" @ProcessID; "[SaveAPAdditionalOptions]" -> NewID.
+CREATE OR REPLACE FUNCTION LoadAPAdditionalOptions(ProcessID integer) RETURNS SETOF APAdditionalOptions
+LANGUAGE sql STABLE AS $$ SELECT o.* FROM APAdditionalOptions o WHERE o.ProcessID = $1 AND NOT o.IsDeleted $$;
+CREATE OR REPLACE FUNCTION SaveAPAdditionalOptions(AdditionalOptionsID integer, ProcessID integer, AutoCheckPostToGL boolean, AutoReadyToPayOnFinalApproval boolean,
+  AllowBoardApprovalManual boolean, AutoHomeownerRefundReadyToPay boolean, IsDeleted boolean, UserID integer) RETURNS TABLE (NewID integer)
+LANGUAGE plpgsql AS $$
+DECLARE id_ integer := $1;
+BEGIN
+  IF coalesce(id_, 0) <= 0 THEN INSERT INTO APAdditionalOptions (ProcessID) VALUES ($2) RETURNING APAdditionalOptions.AdditionalOptionsID INTO id_; END IF;
+  UPDATE APAdditionalOptions o SET ProcessID = $2, AutoCheckPostToGL = coalesce($3, false), AutoReadyToPayOnFinalApproval = coalesce($4, false),
+    AllowBoardApprovalManual = coalesce($5, false), AutoHomeownerRefundReadyToPay = coalesce($6, false), IsDeleted = coalesce($7, false)
+  WHERE o.AdditionalOptionsID = id_;
+  RETURN QUERY SELECT id_;
+END $$;
+-- 060: "[AP_LoadPaymentWorkflowDefinition]" @ClientID / "[AP_LoadPaymentWorkflowDefinitions]" -> the workflows.
+CREATE OR REPLACE FUNCTION AP_LoadPaymentWorkflowDefinition(ClientID integer) RETURNS SETOF PaymentWorkflowDefinitions
+LANGUAGE sql STABLE AS $$ SELECT w.* FROM PaymentWorkflowDefinitions w WHERE w.ClientID = $1 AND NOT w.IsDeleted ORDER BY w.WorkflowID LIMIT 1 $$;
+CREATE OR REPLACE FUNCTION AP_LoadPaymentWorkflowDefinitions() RETURNS SETOF PaymentWorkflowDefinitions
+LANGUAGE sql STABLE AS $$ SELECT w.* FROM PaymentWorkflowDefinitions w WHERE NOT w.IsDeleted ORDER BY w.ClientID $$;
+-- 060: "[AP_LoadBoardAdvancedOptions]" @ClientID / "[AP_LoadAllBoardAdvancedOptions]" -> board approval counts.
+CREATE OR REPLACE FUNCTION AP_LoadBoardAdvancedOptions(ClientID integer) RETURNS TABLE (ClientID integer, BoardApprovedNum integer, AllowBoardApprovedOverride boolean)
+LANGUAGE sql STABLE AS $$ SELECT w.ClientID, w.BoardApprovedNum, w.AllowBoardApprovedOverride FROM PaymentWorkflowDefinitions w WHERE w.ClientID = $1 AND NOT w.IsDeleted $$;
+CREATE OR REPLACE FUNCTION AP_LoadAllBoardAdvancedOptions() RETURNS TABLE (ClientID integer, BoardApprovedNum integer, AllowBoardApprovedOverride boolean)
+LANGUAGE sql STABLE AS $$ SELECT w.ClientID, w.BoardApprovedNum, w.AllowBoardApprovedOverride FROM PaymentWorkflowDefinitions w WHERE NOT w.IsDeleted $$;
+
+-- 060: "[LoadInvoiceByInvoiceID]" @InvoiceID; "[APTEST_LoadInvoices]" -> invoices.
+CREATE OR REPLACE FUNCTION LoadInvoiceByInvoiceID(InvoiceID integer) RETURNS SETOF APInvoiceRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_invoicerows($1) $$;
+CREATE OR REPLACE FUNCTION APTEST_LoadInvoices() RETURNS SETOF APInvoiceRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_invoicerows(NULL) ORDER BY InvoiceID $$;
+-- 056 ApLoad: "[AP_GetInvoiceLastModifiedByID]" @InvoiceID -> LastModified, ModifiedBy.
+CREATE OR REPLACE FUNCTION AP_GetInvoiceLastModifiedByID(InvoiceID integer) RETURNS TABLE (LastModified timestamp, ModifiedBy integer)
+LANGUAGE sql STABLE AS $$ SELECT i.LastModified, i.ModifiedBy FROM Invoices i WHERE i.InvoiceID = $1 $$;
+-- 060: "[GetLineItemsByInvoiceID]" @InvoiceID -> the lines.
+CREATE OR REPLACE FUNCTION GetLineItemsByInvoiceID(InvoiceID integer) RETURNS TABLE (
+  LineItemID integer, InvoiceID integer, InvoiceNumber varchar, VendorCodeID integer, VendorCode varchar, Description varchar, LongDescription text,
+  ExpenseGLAccountID integer, ExpenseAccount text, Amount numeric, CostCenterID integer, CostCenterName varchar, Quantity numeric,
+  UnitOfMeasure varchar, UnitPrice numeric, Is1099Item boolean, Adjustment numeric, WorkOrderNumber varchar, PostingDate timestamp,
+  VendorCredit boolean, ManualVendorCredit boolean, AmountApplied numeric, RemainingBalance numeric, RecNextAmount numeric,
+  ROUnitAccountID integer, UnitID integer, PostingCodeID integer, GLTransactionID integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM LoadInvoiceLineItems($1) $$;
+-- 060: "[LoadInvoiceActions]" @InvoiceID -> the actions taken on it; "[SaveInvoiceAction]" -> NewID.
+CREATE OR REPLACE FUNCTION LoadInvoiceActions(InvoiceID integer) RETURNS TABLE (ActionID integer, InvoiceID integer, StageID integer, ActionType integer,
+  DateActionTaken timestamp, ActionText varchar, Reversed boolean, ReversalID integer, GLTransactionID integer, TakenBy integer, TakenByEmployeeName text)
+LANGUAGE sql STABLE AS $$
+  SELECT a.ActionID, a.InvoiceID, a.StageID, a.ActionType, a.ActionTakenDate, a.ActionText, a.Reversed, a.ReversalID, a.GLTransactionID, a.TakenBy,
+    trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, ''))
+  FROM InvoiceActions a LEFT JOIN Employees e ON e.EmployeeID = a.TakenBy WHERE a.InvoiceID = $1 AND NOT a.IsDeleted ORDER BY a.ActionTakenDate, a.ActionID
+$$;
+CREATE OR REPLACE FUNCTION SaveInvoiceAction(ActionID integer, InvoiceID integer, StageID integer, ActionType integer, ActionTakenDate timestamp, ActionText text,
+  IsDeleted boolean, Reversed boolean, ReversalID integer, GLTransactionID integer, UserID integer) RETURNS TABLE (NewID integer)
+LANGUAGE plpgsql AS $$
+DECLARE id_ integer := $1;
+BEGIN
+  IF coalesce(id_, 0) <= 0 THEN INSERT INTO InvoiceActions (InvoiceID, TakenBy) VALUES ($2, $11) RETURNING InvoiceActions.ActionID INTO id_; END IF;
+  UPDATE InvoiceActions a SET InvoiceID = $2, StageID = coalesce($3, 0), ActionType = coalesce($4, 0), ActionTakenDate = $5, ActionText = $6, IsDeleted = coalesce($7, false),
+    Reversed = coalesce($8, false), ReversalID = coalesce($9, 0), GLTransactionID = coalesce($10, 0) WHERE a.ActionID = id_;
+  RETURN QUERY SELECT id_;
+END $$;
+-- 060: "[PostInvoiceApproval]" @ApproverID, @InvoiceID, @Action, @ClientID, @Name: records an approval (Action: 0 AP, 1 manager, 2 board).
+CREATE OR REPLACE FUNCTION PostInvoiceApproval(ApproverID integer, InvoiceID integer, Action integer, ClientID integer, Name text) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO APApprovals (InvoiceID, ClientID, ApproverType, ApproverID, ApproverName, ApprovalDate, CreatedBy) VALUES ($2, $4, $3, $1, $5, LOCALTIMESTAMP, $1)
+$$;
+
+-- 060 SaveInvoiceHeader: @InvoiceID, @ClientID, @ProcessID, @IsDeleted, @Refund, @UserID -> NewID.
+CREATE OR REPLACE FUNCTION SaveInvoiceHeader(InvoiceID integer, ClientID integer, ProcessID integer, IsDeleted boolean, Refund boolean, UserID integer)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE id_ integer := $1;
+BEGIN
+  IF coalesce(id_, 0) <= 0 THEN
+    INSERT INTO Invoices (ClientID, APGLAccountID, CreatedBy) VALUES ($2, coalesce((SELECT c.APGLAccountID FROM Clients c WHERE c.ClientID = $2), 0), $6)
+    RETURNING Invoices.InvoiceID INTO id_;
+  END IF;
+  UPDATE Invoices i SET ClientID = $2, ProcessID = coalesce($3, 0), IsDeleted = coalesce($4, false), Refund = coalesce($5, false), ModifiedBy = $6, LastModified = LOCALTIMESTAMP
+  WHERE i.InvoiceID = id_;
+  RETURN QUERY SELECT id_;
+END $$;
+-- 060 SaveInvoiceDates: @InvoiceID, @InvoiceDate, @DueDate, @PostingDate, @UserID.
+CREATE OR REPLACE FUNCTION SaveInvoiceDates(InvoiceID integer, InvoiceDate timestamp, DueDate timestamp, PostingDate timestamp, UserID integer) RETURNS void
+LANGUAGE sql AS $$ UPDATE Invoices SET InvoiceDate = $2, DueDate = $3, PostingDate = $4, ModifiedBy = $5, LastModified = LOCALTIMESTAMP WHERE Invoices.InvoiceID = $1 $$;
+-- 060 SaveInvoiceDetails: the invoice's payee, payment and workflow values (41).
+CREATE OR REPLACE FUNCTION SaveInvoiceDetails(InvoiceID integer, InvoiceNumber text, RefNumber text, PayeeType smallint, PayeeID integer, PONumber text,
+  PaymentType smallint, AcctTermID integer, ManualPaymentDate timestamp, ManualCheckNumber bigint, PaymentCCID integer, PaymentGLAccount integer,
+  CombinePayments boolean, Amount numeric, AmountPaid numeric, RemainingBalance numeric, OnHold boolean, OnHoldDate timestamp, Rejected boolean,
+  RejectedDate timestamp, RejectedBy integer, RejectedByRefType integer, RejectedReason text, Voided boolean, VoidDate timestamp, VoidGLTransactionID integer,
+  APPosted boolean, PostingDate timestamp, APApproved boolean, APApprovalDate timestamp, MgrApproved boolean, MgrApprovalDate timestamp, BoardApproved boolean,
+  BoardApprovalDate timestamp, Received boolean, ReceivedDate timestamp, Validated boolean, ValidatedDate timestamp, ReadyToPay boolean, ReadyToPayDate timestamp,
+  UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Invoices SET InvoiceNumber = $2, RefNumber = $3, PayeeType = coalesce($4, 0), PayeeID = coalesce($5, 0), PONumber = $6, PaymentTypeID = coalesce($7, 0),
+    AcctTermID = coalesce($8, 0), ManualPaymentDate = $9, ManualCheckNumber = NULLIF($10, 0)::varchar, PaymentCCID = coalesce($11, 0), PaymentGLAccountID = coalesce($12, 0),
+    CombinePayments = coalesce($13, false), Amount = coalesce($14, 0), OnHold = coalesce($17, false), OnHoldDate = $18, Rejected = coalesce($19, false),
+    RejectedDate = $20, RejectedBy = coalesce($21, 0), RejectedReason = $23, Voided = coalesce($24, false), VoidDate = $25, VoidGLTransactionID = coalesce($26, 0),
+    APPosted = coalesce($27, false), PostingDate = $28, APApproved = coalesce($29, false), APApprovedDate = $30, MgrApproved = coalesce($31, false),
+    MgrApprovedDate = $32, BoardApproved = coalesce($33, false), BoardApprovedDate = $34, Received = coalesce($35, false), ReceivedDate = $36,
+    Validated = coalesce($37, false), ValidatedDate = $38, ReadyToPay = coalesce($39, false), ReadyToPayDate = $40, ModifiedBy = $41, LastModified = LOCALTIMESTAMP
+  WHERE Invoices.InvoiceID = $1
+$$;
+-- 060 SaveLineItemforInvoice: the line's values -> NewID.
+CREATE OR REPLACE FUNCTION SaveLineItemforInvoice(LineItemID integer, InvoiceID integer, VendorCodeID integer, ShortDesc text, LongDesc text, ExpenseGLID integer,
+  Amount numeric, CostCenterID integer, Quantity numeric, UnitOfMeasure text, UnitPrice numeric, Is1099 boolean, Adjustment numeric, WONumber text,
+  PostingDate timestamp, GLTransID integer, VendorCredit boolean, RecNextAmount numeric, ManualVendorCredit boolean, RentalOwnerID integer, RentalUnitID integer,
+  PostingCodeID integer, IsDeleted boolean, UserID integer) RETURNS TABLE (NewID integer)
+LANGUAGE plpgsql AS $$
+DECLARE id_ integer;
+BEGIN
+  SELECT s.NewID INTO id_ FROM SaveInvoiceLineItem($1, $2, $3, $4, $5, $6, $7, $8, $9::real, $10, $11, $12, $13, $14, NULL, $17, $19, $15, $18, $20, $21, $22, $24) s;
+  UPDATE InvoiceLineItems SET GLTransactionID = coalesce($16, 0), IsDeleted = coalesce($23, false) WHERE InvoiceLineItems.LineItemID = id_;
+  RETURN QUERY SELECT id_;
+END $$;
+
+-- 060 lookups of the invoice entry of the new AP process.
+CREATE OR REPLACE FUNCTION LoadClientsforInvoice(UserID integer) RETURNS SETOF Clients
+LANGUAGE sql STABLE AS $$ SELECT c.* FROM Clients c ORDER BY c.ClientName $$;
+CREATE OR REPLACE FUNCTION LoadClientforInvoice(ClientID integer) RETURNS SETOF Clients
+LANGUAGE sql STABLE AS $$ SELECT c.* FROM Clients c WHERE c.ClientID = $1 $$;
+CREATE OR REPLACE FUNCTION LoadAssignedClientsShortNew(UserID integer) RETURNS TABLE (ClientID integer, ClientName varchar, ClientCode varchar)
+LANGUAGE sql STABLE AS $$ SELECT c.ClientID, c.ClientName, c.ClientCode FROM Clients c ORDER BY c.ClientName $$;
+CREATE OR REPLACE FUNCTION LoadLineItemGLAccountsforInvoice(UserID integer) RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar,
+  AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer)
+LANGUAGE sql STABLE AS $$ SELECT g.* FROM Clients c, LATERAL ap_glaccounts(c.ClientID, 0) g $$;
+CREATE OR REPLACE FUNCTION APLoadInvoicePaymentGLAccounts() RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar,
+  AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer)
+LANGUAGE sql STABLE AS $$ SELECT g.* FROM Clients c, LATERAL ap_glaccounts(c.ClientID, 3) g $$;
+CREATE OR REPLACE FUNCTION APLoadClientAccounts(ClientID integer) RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar,
+  AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_glaccounts($1, 0) $$;
+CREATE OR REPLACE FUNCTION LoadCostCentersforInvoice(UserID integer) RETURNS TABLE (CostCenterID integer, ClientID integer, CostCenterNumber integer, CostCenterName varchar)
+LANGUAGE sql STABLE AS $$ SELECT cc.CostCenterID, cc.ClientID, cc.CostCenterNumber, cc.CostCenterName FROM CostCenters cc WHERE NOT cc.IsDeleted ORDER BY cc.ClientID, cc.CostCenterNumber $$;
+CREATE OR REPLACE FUNCTION LoadPaymentTermsforInvoice() RETURNS TABLE (AcctTermID integer, AcctTerm varchar, Days integer, IsDefault boolean)
+LANGUAGE sql STABLE AS $$ SELECT * FROM LoadAcctTerms() $$;
+CREATE OR REPLACE FUNCTION LoadPayeesforInvoice(IncludeVendorAddress boolean, UserID integer) RETURNS TABLE (PayeeID integer, PayeeType integer, PayeeName varchar, PayeeCode varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT v.VendorID, 14, v.CompanyName, v.VendorCode FROM Vendors v WHERE NOT v.IsDeleted
+  UNION ALL SELECT o.PayeeID, 402, o.PayeeName, NULL FROM OtherPayees o WHERE NOT o.IsDeleted ORDER BY 3
+$$;
+CREATE OR REPLACE FUNCTION LoadPayeeforInvoice(PayeeID integer, PayeeType integer) RETURNS TABLE (PayeeName varchar, Address1 varchar, Address2 varchar,
+  City varchar, State varchar, Zip varchar, Country varchar, UnitNumber varchar, RemitAddress1 varchar, RemitAddress2 varchar, RemitCity varchar,
+  RemitState varchar, RemitZip varchar, RemitCountry varchar)
+LANGUAGE sql STABLE AS $$ SELECT * FROM GetPayeeAddress($2, $1) $$;
+CREATE OR REPLACE FUNCTION LoadAcceptedPaymentTypesforInvoice() RETURNS TABLE (VendorID integer, Bitmask integer)
+LANGUAGE sql STABLE AS $$ SELECT v.VendorID, v.PaymentTypesAccepted FROM Vendors v WHERE NOT v.IsDeleted $$;
+CREATE OR REPLACE FUNCTION AP_GetLastPaymentInfoForClient(ClientID integer) RETURNS TABLE (ClientID integer, AccountID integer, CCID integer)
+LANGUAGE sql STABLE AS $$ SELECT c.ClientID, c.LastPaymentGLAccountID, c.LastPaymentCCID FROM Clients c WHERE c.ClientID = $1 $$;
+CREATE OR REPLACE FUNCTION AP_UpdateClientLastPaymentInfo(ClientID integer, AccountID integer, CCID integer) RETURNS void
+LANGUAGE sql AS $$ SELECT UpdateLastPaymentGLAccountID($1, $2, $3) $$;
+CREATE OR REPLACE FUNCTION AP_CheckInvoiceNumberUsage(ClientID integer, PayeeID integer, PayeeType integer, InvoiceID integer, InvoiceNumber text) RETURNS TABLE (InvoiceCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT count(*)::integer FROM Invoices i WHERE i.PayeeType = $3 AND i.PayeeID = $2 AND lower(i.InvoiceNumber) = lower($5) AND i.InvoiceID <> coalesce($4, 0)
+    AND NOT i.Voided AND NOT i.IsDeleted
+$$;
+CREATE OR REPLACE FUNCTION AP_GetClientVendorIDs() RETURNS TABLE (ClientID integer, VendorID integer)
+LANGUAGE sql STABLE AS $$ SELECT a.RefID, a.VendorID FROM VendorAssignments a WHERE a.RefType = 1 AND NOT a.DoNotAllow $$;
+CREATE OR REPLACE FUNCTION AP_ValidateVendorLineItemCode(VendorCodeID integer, VendorCode text, VendorID integer, ClientID integer, Description text,
+  ExpenseGLAccountID integer, CostCenterID integer, UserID integer) RETURNS TABLE (VendorCodeID integer)
+LANGUAGE sql STABLE AS $$ SELECT coalesce(NULLIF($1, 0), (SELECT a.VendorAssignmentID FROM VendorAssignments a WHERE a.VendorID = $3 AND a.RefType = 1 AND a.RefID = $4 LIMIT 1), 0) $$;
+CREATE OR REPLACE FUNCTION LoadBudgetBalanceforAcctID(AccountID integer) RETURNS TABLE (AccountID integer, BudgetAmount numeric, CurrentAmount numeric, RemainingAmount numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT $1, 0::numeric, b.Balance, -b.Balance FROM GetAccountBalance(0, $1) b
+$$;
+CREATE OR REPLACE FUNCTION AP_LoadGLEntriesForInvoice(InvoiceID integer) RETURNS SETOF GeneralLedger
+LANGUAGE sql STABLE AS $$ SELECT * FROM LoadInvoiceGLEntries($1) $$;
+CREATE OR REPLACE FUNCTION AP_LoadAppliedPaymentsByInvoiceID(InvoiceID integer) RETURNS SETOF AppliedPaymentsAP
+LANGUAGE sql STABLE AS $$ SELECT a.* FROM AppliedPaymentsAP a WHERE a.InvoiceID = $1 AND NOT a.IsDeleted ORDER BY a.ID $$;
+CREATE OR REPLACE FUNCTION AP_LoadAppliedPaymentsByPaymentID(PaymentID integer) RETURNS SETOF AppliedPaymentsAP
+LANGUAGE sql STABLE AS $$ SELECT a.* FROM AppliedPaymentsAP a WHERE a.PaymentID = $1 AND NOT a.IsDeleted ORDER BY a.ID $$;
+CREATE OR REPLACE FUNCTION AP_LoadPaymentInvoices(PaymentID integer) RETURNS SETOF APInvoiceRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM LoadInvoicesLinkedToPayment($1) $$;
+CREATE OR REPLACE FUNCTION AP_LoadPaymentIDsByInvoiceID(InvoiceID integer) RETURNS TABLE (PaymentID integer)
+LANGUAGE sql STABLE AS $$ SELECT k.PaymentID FROM LinkInvoiceToPayment k WHERE k.InvoiceID = $1 AND NOT k.IsDeleted ORDER BY k.PaymentID $$;
+CREATE OR REPLACE FUNCTION LoadDataAudit() RETURNS TABLE (LogID integer, RefType integer, RefID integer, Action varchar, UserID integer, Description text, ModifiedDate timestamp)
+LANGUAGE sql STABLE AS $$ SELECT l.LogID, l.RefType, l.RefID, l.Action, l.UserID, l.Description, l.LogDate FROM APLog l ORDER BY l.LogDate DESC $$;
+CREATE OR REPLACE FUNCTION ClearPayment(PaymentID integer) RETURNS void
+LANGUAGE sql AS $$ SELECT ClearPayment($1, 0) $$;
+-- 060 SaveVendorCreditMemo sends Is1099Item as an integer.
+CREATE OR REPLACE FUNCTION SaveVendorCreditMemo(VendorCreditID integer, ClientID integer, PayeeType integer, PayeeID integer, Description text,
+  RefNumber text, Amount numeric, PostToGLDate timestamp, PostToGL boolean, EntryDate timestamp, GLExpenseAccount integer, GLDebitAccount integer,
+  GLTransactionID integer, CostCenterID integer, Is1099Item integer, VoidGLTransactionID integer, IsDeleted boolean, UserID integer)
+RETURNS TABLE (NewID integer) LANGUAGE sql AS $$
+  SELECT * FROM SaveVendorCreditMemo($1, $2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, $14, coalesce($15, 0) <> 0, $16, $17, $18)
+$$;
+-- 060 GetRecurringInvoices: @in_ClientID, @in_PayeeID, @in_UserID -> the payee's memorized invoices there.
+DROP FUNCTION IF EXISTS GetRecurringInvoices(integer);
+CREATE OR REPLACE FUNCTION GetRecurringInvoices(ClientID integer, PayeeID integer, UserID integer) RETURNS SETOF APInvoiceRow
+LANGUAGE sql STABLE AS $$
+  SELECT r.* FROM ap_invoicerows(NULL) r WHERE r.Recurring AND NOT r.Voided AND (coalesce($1, 0) = 0 OR r.ClientID = $1) AND (coalesce($2, 0) = 0 OR r.PayeeID = $2)
+$$;
+
+-- ===== Check layouts, assigned associations, notes, bank account requests =====
+
+-- Check printing, frmPayment, payment viewer: "EXEC LoadCheckSetting <ClientID>" -> the association's layout, else the default.
+CREATE OR REPLACE FUNCTION LoadCheckSetting(ClientID integer) RETURNS SETOF CheckSettings
+LANGUAGE sql STABLE AS $$
+  SELECT s.* FROM CheckSettings s WHERE NOT s.IsDeleted AND (s.ClientID = $1 OR s.IsDefault) ORDER BY s.ClientID = $1 DESC, s.CheckSettingID LIMIT 1
+$$;
+-- 060, 041, 092: "[LoadCheckSettings]" -> every layout (DisplayName: its name).
+CREATE OR REPLACE FUNCTION LoadCheckSettings() RETURNS TABLE (CheckSettingID integer, ClientID integer, Name text, DisplayName text, IsDefault boolean, AccountID integer)
+LANGUAGE sql STABLE AS $$ SELECT s.CheckSettingID, s.ClientID, s.Name, s.Name, s.IsDefault, 0 FROM CheckSettings s WHERE NOT s.IsDeleted ORDER BY s.Name $$;
+
+-- Many forms: "EXEC LoadAssignedClients <UserID>" -> the associations the user works with.
+CREATE OR REPLACE FUNCTION LoadAssignedClients(UserID integer) RETURNS TABLE (ClientID integer, ClientName varchar, ClientCode varchar, Inactive boolean,
+  CategoryID integer, Category varchar, VendorID integer, Vendor varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName, c.ClientCode, false, 0, NULL::varchar, 0, NULL::varchar FROM Clients c ORDER BY c.ClientName
+$$;
+
+-- frmAccountNotes, LeaseProfile, 056: "EXEC LoadCombinedNotes <UnitAccountID>, <UnitID>, <filter>" -> the notes of the
+-- account (RefType 13) and of its home (RefType 3).
+CREATE OR REPLACE FUNCTION LoadCombinedNotes(UnitAccountID integer, UnitID integer, Filter integer) RETURNS SETOF Notes
+LANGUAGE sql STABLE AS $$
+  SELECT n.* FROM Notes n WHERE NOT n.IsDeleted AND ((n.RefType = 13 AND n.RefID = $1) OR (n.RefType = 3 AND n.RefID = $2)) ORDER BY n.NoteID DESC
+$$;
+
+-- 025, frmRequestNewBankAccount: "[SaveBankAccountRequest]" @AccountID, @AccountNumber, @Status, @UserID -> NewID;
+-- CommonFunctions: @in_AccountID, @in_SubmitDate, @in_AccountNumber, @in_Status, @in_UserID, @io_RequestID (in/out).
+CREATE OR REPLACE FUNCTION SaveBankAccountRequest(AccountID integer, AccountNumber text, Status integer, UserID integer) RETURNS TABLE (NewID integer)
+LANGUAGE sql AS $$
+  INSERT INTO BankAccountRequests (AccountID, AccountNumber, Status, SubmitDate, CreatedBy) VALUES ($1, $2, coalesce($3, 0), LOCALTIMESTAMP, $4) RETURNING RequestID
+$$;
+CREATE OR REPLACE FUNCTION SaveBankAccountRequest(AccountID integer, SubmitDate timestamp, AccountNumber text, Status integer, UserID integer, RequestID integer)
+RETURNS TABLE (io_RequestID integer) LANGUAGE plpgsql AS $$
+DECLARE id_ integer := $6;
+BEGIN
+  IF coalesce(id_, 0) <= 0 THEN INSERT INTO BankAccountRequests (CreatedBy) VALUES ($5) RETURNING BankAccountRequests.RequestID INTO id_; END IF;
+  UPDATE BankAccountRequests r SET AccountID = coalesce($1, 0), SubmitDate = $2, AccountNumber = $3, Status = coalesce($4, 0) WHERE r.RequestID = id_;
+  UPDATE Accounts SET BankAccountRequestID = id_ WHERE Accounts.AccountID = $1;
+  RETURN QUERY SELECT id_;
+END $$;
