@@ -11,5 +11,19 @@ if [ ! -f "$key/values.xml" ]; then
   printf '<values>\n<value name="Install"\ntype="int">1</value>\n</values>\n' > "$key/values.xml"
 fi
 eval "$(bash db/setup.sh sample)"
+# The update check at each start reads update-urls.json (UpdateUrls.FilePath: Caliber/update-urls.json in
+# the user's application data, $XDG_CONFIG_HOME or ~/.config under Mono). Where the user has none, it gets
+# the address of a feed file on this machine (the updater's XML appcast) that names the running version,
+# so the check runs here and finds nothing newer.
+appdata="${XDG_CONFIG_HOME:-$HOME/.config}/Caliber"
+if [ ! -f "$appdata/update-urls.json" ]; then
+  version="$(monodis --assembly 005_Caliber/src/bin/Debug/Caliber.exe | sed -n 's/^Version: *//p')"
+  mkdir -p "$appdata"
+  printf '<?xml version="1.0" encoding="UTF-8"?>\n<item>\n  <version>%s</version>\n  <url>file://%s/caliber-setup.exe</url>\n  <mandatory>false</mandatory>\n</item>\n' \
+    "$version" "$appdata" > "$appdata/caliber-desktop-update.xml"
+  printf '{\n  "update-url": "file://%s/caliber-desktop-update.xml",\n  "update-url-64": "file://%s/caliber-desktop-update.xml"\n}\n' \
+    "$appdata" "$appdata" > "$appdata/update-urls.json"
+fi
 cd 005_Caliber/src/bin/Debug
-MONO_IOMAP=all exec xvfb-run -a mono Caliber.exe "$@"
+# The program is written for a US locale (its currency text, dates); Mono takes its culture from LANG.
+exec env LANG=en_US.UTF-8 MONO_IOMAP=all xvfb-run -a mono Caliber.exe "$@"
