@@ -1,0 +1,121 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports DevExpress.XtraBars
+Imports Xunit
+
+' The main window after the login, from the steps behind the edition check in
+' frmMain.AfterLoginProcess (the check itself is not run): DT = the logged-in data object,
+' LoadUsr, AfterSuccessfulLogin.
+Public Class MainWindowTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+    End Sub
+
+    <Fact>
+    Public Sub AfterTheLogin_TheMainWindowShowsItsMenuStatusBarAndHomeDashboard()
+        LogIn()
+        Sta.Run(Sub()
+                    Dim main As Caliber.frmMain = ShowMainWindowLoggedIn()
+                    Try
+                        Dim menu As ToolStrip = Strip(main, DockStyle.Top)
+                        Dim status As ToolStrip = Strip(main, DockStyle.Bottom)
+                        Assert.True(menu.Visible AndAlso menu.Height > 0 AndAlso status.Visible AndAlso status.Height > 0)
+                        Assert.Contains("File", menu.Items.Cast(Of ToolStripItem).Select(Function(i) i.Text))
+                        Assert.Contains("Logged in as: Maria Lopez", status.Items.Cast(Of ToolStripItem).Select(Function(i) i.Text.Trim()))
+                        ' The dashboard switch of the tree's home node has run: ucAdmin shows, with the home dashboard current.
+                        Assert.True(main.Controls.OfType(Of Caliber.ucAdmin)().Single().Visible)
+                        Assert.IsType(Of Caliber.ucHome)(Caliber.Globals.gCore.CurrentDashboard)
+                    Finally
+                        main.Close()
+                    End Try
+                End Sub)
+    End Sub
+
+    ' Master Bank List (MasterBankListToolStripMenuItem): the form as its handler makes and loads it;
+    ' the positive pay formats list NONE first, then the others by name.
+    <Fact>
+    Public Sub MasterBankList_Opens_WithThePositivePayFormatsNoneFirstThenByName()
+        LogIn()
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmBankManagement(False)
+                        f.LoadForm(False)
+                        f.Show()
+                        Assert.True(f.Visible)
+                        Dim cmb = CType(f.Controls.Find("cmbPositivePayOutput", True).Single(), ControlsLib.BMComboBox)
+                        Dim names As String() = cmb.Items.Cast(Of SharedObjects.ComboObj).Select(Function(o) o.Text).ToArray()
+                        Assert.Equal([Enum].GetValues(GetType(AlmeVo.Enums.PositivePayOutputTypes)).Length, names.Length)
+                        Assert.Equal("NONE", names(0))
+                        Assert.Equal(names.Skip(1).OrderBy(Function(n) n).ToArray(), names.Skip(1).ToArray())
+                        Assert.Contains("Caliber Default", names)
+                    End Using
+                End Sub)
+    End Sub
+
+    ' The update check (AutoUpdaterWrapper, as Check Version runs it) reads the feed that update-urls.json
+    ' names: one naming the running version has no update, one naming a newer version has.
+    <Fact>
+    Public Sub UpdateCheck_TellsAFeedNamingANewerVersion_FromOneNamingTheRunningVersion()
+        Dim running As New Version(New Caliber.AutoUpdaterWrapper(WriteFeed("0.0.0.0")).InstalledVersionNumber)
+        Dim same As New Caliber.AutoUpdaterWrapper(WriteFeed(running.ToString()))
+        Dim newer As New Caliber.AutoUpdaterWrapper(WriteFeed(New Version(running.Major + 1, 0, 0, 0).ToString()))
+        Assert.Equal({False, True}, {same.IsUpdateAvailable, newer.IsUpdateAvailable})
+        Assert.Equal((running.Major + 1) & ".0.0.0", newer.LatestVersionNumber)
+        ' A feed that cannot be read fails the check.
+        Assert.ThrowsAny(Of Exception)(Function() New Caliber.AutoUpdaterWrapper(New Uri(IO.Path.Combine(IO.Path.GetTempPath(), "no-such-feed.xml")).AbsoluteUri))
+    End Sub
+
+    ' The update feed as 005_Caliber/start.sh writes it.
+    Private Shared Function WriteFeed(version As String) As String
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "caliber-feed-" & Guid.NewGuid().ToString("N") & ".xml")
+        IO.File.WriteAllText(path, "<?xml version=""1.0"" encoding=""UTF-8""?>" & vbLf & "<item><version>" & version & "</version><url>file:///nonexistent/caliber-setup.exe</url><mandatory>false</mandatory></item>")
+        Return New Uri(path).AbsoluteUri
+    End Function
+
+    ' The login form's work: the sample employee logged in on the data object (Data.Login).
+    Private Sub LogIn()
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(0, AlmeVo.Enums.UserTypes.Employee, "manager", "Welcome1")
+        Dim er As String = ""
+        Assert.True(mDB.Data.Login(er), er)
+        Common_Objects.Globals.SecurityService = mDB.Data.SecurityService
+        Common_Objects.Globals.DT = mDB.Data
+        Caliber.Globals.DT = mDB.Data
+    End Sub
+
+    ' The main window shown (its start-up update check and login form left out: bStartUp off), then
+    ' the steps behind the edition check. The dialogs it opens on the way (status, What's New,
+    ' messages) are closed as they come.
+    Private Shared Function ShowMainWindowLoggedIn() As Caliber.frmMain
+        Dim closer As New Timer With {.Interval = 200}
+        AddHandler closer.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                        If f.Modal Then f.Close()
+                                    Next
+                                End Sub
+        closer.Start()
+        Dim main As New Caliber.frmMain()
+        Dim t As Type = GetType(Caliber.frmMain)
+        Const flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+        t.GetField("bStartUp", flags).SetValue(main, False)
+        main.Show()
+        Application.DoEvents()
+        t.GetMethod("LoadUsr", flags).Invoke(main, Nothing)
+        t.GetField("cp", flags).SetValue(main, New CaliberData.ConnectionParameters(Caliber.Globals.DT.ConnectionString, Caliber.Globals.DT.URL, Caliber.Globals.DT.ConnectionType, SharedObjects.Globals.gUsr))
+        t.GetMethod("AfterSuccessfulLogin", flags).Invoke(main, Nothing)
+        For i As Integer = 1 To 10
+            Application.DoEvents()
+        Next
+        closer.Stop()
+        Return main
+    End Function
+
+    ' The strip of the bar that stands in the main window's dock control on that side.
+    Private Shared Function Strip(main As Form, side As DockStyle) As ToolStrip
+        Dim dock As BarDockControl = main.Controls.OfType(Of BarDockControl)().Single(Function(d) d.Dock = side)
+        Return dock.Controls.OfType(Of ToolStrip)().Single()
+    End Function
+
+End Class
