@@ -24,8 +24,8 @@ namespace System.Data.OleDb
 
         private sealed class Tok
         {
-            public K Kind; public string Text;
-            public Tok(K kind, string text) { Kind = kind; Text = text; }
+            public K Kind; public string Text, Written;
+            public Tok(K kind, string text) { Kind = kind; Text = Written = text; }
             public bool Is(string word) => Kind == K.Word && string.Equals(Text, word, StringComparison.OrdinalIgnoreCase);
             public bool IsSym(string s) => Kind == K.Sym && Text == s;
             public override string ToString() => Text;
@@ -123,7 +123,7 @@ namespace System.Data.OleDb
                     i++;
                     var sb = new StringBuilder();
                     while (i < s.Length) { if (s[i] == close) { if (At(s, i + 1, close)) { sb.Append(close); i += 2; } else { i++; break; } } else sb.Append(s[i++]); }
-                    list.Add(new Tok(K.QIdent, "\"" + sb.ToString().Replace("\"", "\"\"").ToLowerInvariant() + "\""));
+                    list.Add(new Tok(K.QIdent, "\"" + sb.ToString().Replace("\"", "\"\"").ToLowerInvariant() + "\"") { Written = s.Substring(start, i - start) });
                     continue;
                 }
                 if (c == '@' || char.IsLetter(c) || c == '_' || c == '#')
@@ -317,7 +317,7 @@ namespace System.Data.OleDb
                 int nameEnd = n;
                 while (Next(t, nameEnd + 1) < t.Count && t[Next(t, nameEnd + 1)].IsSym(".") && Next(t, Next(t, nameEnd + 1) + 1) < t.Count)
                     nameEnd = Next(t, Next(t, nameEnd + 1) + 1);
-                var written = string.Concat(t.Skip(n).Take(nameEnd - n + 1).Select(y => y.Text));
+                var written = string.Concat(t.Skip(n).Take(nameEnd - n + 1).Select(y => y.Written));
                 var name = ProcedureName(written);
                 if (!procedureExists(name)) throw NotFound(written);
 

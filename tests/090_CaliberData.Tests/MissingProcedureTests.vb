@@ -35,7 +35,7 @@ Public Class MissingProcedureTests
     <Fact>
     Public Sub SelectFill_OfAnExecOfAMissingProcedure_ReturnsFalseWithSqlServersMessage()
         Dim er As String = "", ds As New DataSet
-        Assert.False(mData.SelectFill("EXEC LoadNotWrittenYet 1, @Name = 'x'", "T", ds, er))
+        Assert.False(mData.SelectFill("EXEC [LoadNotWrittenYet] 1, @Name = 'x'", "T", ds, er))
         Assert.Contains("Could not find stored procedure 'LoadNotWrittenYet'.", er)
     End Sub
 End Class
