@@ -142,7 +142,8 @@ namespace DevExpress.XtraBars
                 if (form == value) return;
                 if (form != null) foreach (var d in DockControls) if (d.Parent == form) form.Controls.Remove(d);
                 form = value;
-                if (form != null) foreach (var d in DockControls) if (!(d is StandaloneBarDockControl)) form.Controls.Add(d);
+                // A TabControl takes only TabPages: a manager whose form is one keeps its dock controls unparented.
+                if (form != null && !(form is TabControl)) foreach (var d in DockControls) if (!(d is StandaloneBarDockControl)) form.Controls.Add(d);
                 HookShortcuts();
             }
         }

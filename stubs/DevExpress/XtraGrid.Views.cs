@@ -578,7 +578,7 @@ namespace DevExpress.XtraGrid.Views.Base
                     if (c.AppearanceCell.Options.UseBackColor) dc.DefaultCellStyle.BackColor = c.AppearanceCell.BackColor;
                     if (c.AppearanceCell.Options.UseForeColor) dc.DefaultCellStyle.ForeColor = c.AppearanceCell.ForeColor;
                 }
-                g.RowCount = rows.Count;
+                g.RowCount = vis.Count > 0 ? rows.Count : 0; // a grid with no column holds no row
                 ApplyOptions(g);
                 ShowSelection();
                 g.Invalidate();
