@@ -3,3 +3,1525 @@
 -- SELECT * FROM name(a, b), binding parameters by position; output parameters are read from the
 -- columns of the same name. Each is written from what its callers send and read. Loaded by
 -- db/setup.sh after db/schema.sql.
+
+-- (drop block) A reload replaces these functions whatever their earlier result columns were
+-- (CREATE OR REPLACE cannot change a result type): the ones of this file are dropped first.
+DO $$
+DECLARE f regprocedure;
+BEGIN
+  FOR f IN SELECT p.oid::regprocedure FROM pg_proc p JOIN pg_namespace n ON n.oid = p.pronamespace
+           WHERE n.nspname = current_schema() AND p.proname = ANY (ARRAY[
+             'checkachbatchpost', 'checkallowdepositreopen', 'cleanupsinglestepdelinquencies', 'clearachbatch', 'clearpositivepayfile', 'commitachbatch',
+             'createnewdepositregister', 'createpospayfile', 'deleteachdefinition', 'deletedefaultimportdefinitions', 'deleteinterestrunprocess', 'diag_fixoverapplicationsbyclient',
+             'getachopenbalancesbyclient', 'getachopenbalancesforprocessbyartransactionids', 'getallclientdelinquencystatuses', 'getalldelinquencyletterrecipients', 'getaraccountingbasisforclient', 'getbankdetailsfromlockboxcode',
+             'getbatchreport', 'getclientimportdetail', 'getcorrectpostingdateforcharge', 'getcountnotificationprocesses', 'getcurrentmostadvanceddelstageid', 'getdataforrentalownertransactions',
+             'getdefaultimportdefinitions', 'getdeleteddeposititems', 'getdelinquencyitemcharges', 'getisvalidlockboxbank', 'getlatefeeexceptionsbyclient', 'getlinkedpostingcodesbyip',
+             'getlinkedpostingcodesbylfp', 'getmanualreasonid', 'getnextbatchid', 'getnextsplitlinkid', 'getonetimeachclientsperbank', 'getopendepositid2',
+             'getpositivepayfilecolumnsbyoutputtype', 'getpositivepayfileconfigbyoutputtype', 'getpositivepayfileconfigcolumnvaluereplacements', 'getunitaccountitemstoaddtodeposit', 'getvalidationbillingrecords', 'getvalidationfrequency',
+             'getvalidationpostingcodes', 'getvalidationpostingcodesbybank', 'loadachbatchitems', 'loadachdefinitions', 'loadallclientdelinquencyoverrides', 'loadallclientdelinquencyprocessess',
+             'loadalldelinquencystagefeeoverrides', 'loadalldelinquencystages', 'loadappliedpaymentsforopencharges', 'loadapplypaymentspostingcodes', 'loadartransactionsforexistingdelinquency', 'loadclientachdefinitions',
+             'loadclientachtransactionaccounts', 'loadclientcollectionpolicy', 'loadclientdelinquencyprocessess', 'loadclientdelinquencysettings', 'loadclientprocessoverrides', 'loadclientvalidationtransactionaccounts',
+             'loaddelinquencies', 'loaddelinquenciesunitaccount', 'loaddelinquency', 'loaddelinquencyactions', 'loaddelinquencyclientfeetypesettings', 'loaddelinquencyclients',
+             'loaddelinquencyclientsettings', 'loaddelinquencyfeetypes', 'loaddelinquencyopenprocessesbyclient', 'loaddelinquencypastpostings', 'loaddelinquencyprintbatches', 'loaddelinquencyprintbatchitems',
+             'loaddelinquencyprocessestoclosebyclient', 'loaddelinquencystage', 'loaddelinquencystagefeeoverrides', 'loaddelinquencystagemanualstatus', 'loaddelinquencysummarychargesmultiple', 'loaddelinquencysummarydocuments',
+             'loaddelinquencysummarynotes', 'loaddelinquencyvendors', 'loaddepositentrybatch', 'loaddeposits', 'loaddepositslipinfo', 'loaddepositslipsettings',
+             'loadgrouplockboxcodes', 'loadinterestprocess', 'loadinterestprocesses', 'loadlastpaymentdatabyclientbytacct', 'loadlatefeeexceptions', 'loadlinkedruninterestprocesses',
+             'loadlockboxverificationdatabyclient', 'loadlockboxverificationdatabyclient_priorownerswithbalanceonly', 'loadmanualreasons', 'loadnonstandardachsettings', 'loadopenbalancesbyclienttodate', 'loadopenchargesbyclientwithappliedinteresttodate',
+             'loadopenchargesbyunitaccount', 'loadopendelinquencychargesbyclientandpc', 'loadopendelinquencychargesbyclientshort', 'loadopendelinquencychargesbyunitaccount', 'loadopendepositsformultiple', 'loadpaymentsforpositivepayoutput',
+             'loadpendingachbatches', 'loadpendingachpaymentbatches', 'loadpostinginfobyacctnumandlockboxcode', 'loadprimarypaymentpostingcodeforclient', 'loadrentalgrouprentpostingcodes', 'loadrentalgrouprentpostingcodesbyclient',
+             'loadunappliedpayments', 'loadunitaccountautoapplydebits', 'loadunitaccountautoapplydebitsbyclient', 'loadunitaccountautoapplydebitsbyunitaccount', 'loadunitaccountpayments', 'loadunitaccountpaymentsbyclient',
+             'loadunitaccountpaymentsbyclientbyartid', 'migratedeposititem', 'payments_ach_batches', 'payments_delinquency_rows', 'payments_deposit_rows', 'payments_lockbox_codes',
+             'payments_open_charges', 'payments_open_debits', 'payments_open_deposits', 'payments_open_items', 'payments_open_payments', 'payments_owner_name',
+             'payments_unitaccount_by_number', 'payments_validation_rows', 'postappliedinterestentry', 'reloaddelinquency', 'reloaddelinquencysummary', 'reopendeposititem',
+             'report_securitydeposits', 'reports_depositlisting', 'saveclientcollectionpolicy', 'savedefaultimportdefinition', 'savedelinquency', 'savedelinquencyprintbatch',
+             'savedelinquencyprintbatchitem', 'saveinterestprocess', 'saveinterestrunprocess', 'savelatefeeprocess', 'savemanualprocessreason', 'savepospayitem',
+             'sched_quavenopositivepay', 'setdelinquencywebaccessbyunitaccount', 'setquavenopospay', 'superadvancedelinquency', 'unitaccountachcount', 'updatestagedisplayorder']) LOOP
+    EXECUTE 'DROP FUNCTION ' || f || ' CASCADE';
+  END LOOP;
+END $$;
+-- (end of drop block)
+
+-- ===================================================================== deposits
+
+-- frmSelectOpenDepositRegister / frmDepositsViewer (New): opens a new deposit register for the
+-- client and bank GL account; output DepositID.
+CREATE OR REPLACE FUNCTION CreateNewDepositRegister(p_clientid integer, p_bankaccountid integer, p_userid integer, p_allowmultiple boolean)
+RETURNS TABLE (DepositID integer) LANGUAGE sql AS $$
+  INSERT INTO Deposits (ClientID, BankAccountID, UserID, IsOpen, OpenDate, CreatedBy)
+  VALUES (p_clientid, p_bankaccountid, p_userid, true, LOCALTIMESTAMP, p_userid)
+  RETURNING DepositID;
+$$;
+
+-- The open registers of a client and bank account (for the user when several may be open).
+CREATE OR REPLACE FUNCTION payments_open_deposits(p_clientid integer, p_bankaccountid integer, p_userid integer, p_allowmultiple boolean)
+RETURNS SETOF integer LANGUAGE sql AS $$
+  SELECT d.DepositID FROM Deposits d
+  WHERE d.ClientID = p_clientid AND d.BankAccountID = p_bankaccountid AND d.IsOpen AND NOT d.IsDeleted
+    AND (NOT COALESCE(p_allowmultiple, false) OR d.UserID = p_userid)
+  ORDER BY d.DepositID;
+$$;
+
+-- DepositBucket (deposit entry): the open register a posted deposit goes on; with one register a
+-- client and bank account, one is opened when none is; 0 lets the user choose among several.
+CREATE OR REPLACE FUNCTION GetOpenDepositID2(p_clientid integer, p_bankaccountid integer, p_userid integer, p_allowmultiple boolean, p_transactionid integer)
+RETURNS TABLE (DepositID integer) LANGUAGE plpgsql AS $$
+DECLARE n integer; id integer;
+BEGIN
+  SELECT count(*), min(x) INTO n, id FROM payments_open_deposits(p_clientid, p_bankaccountid, p_userid, p_allowmultiple) x;
+  IF n = 0 AND NOT COALESCE(p_allowmultiple, false) THEN
+    SELECT c.DepositID INTO id FROM CreateNewDepositRegister(p_clientid, p_bankaccountid, p_userid, p_allowmultiple) c;
+  ELSIF n <> 1 THEN
+    id := 0;
+  END IF;
+  RETURN QUERY SELECT COALESCE(id, 0);
+END $$;
+
+-- frmDepositItems (Reopen): whether the register may open again, i.e. no other register of its
+-- client and bank account is open (of the same user when several may be open).
+CREATE OR REPLACE FUNCTION CheckAllowDepositReopen(p_depositid integer, p_allowmultiple boolean, p_userid integer)
+RETURNS TABLE (AllowReopen boolean) LANGUAGE sql AS $$
+  SELECT NOT EXISTS (SELECT 1 FROM Deposits o JOIN Deposits d ON d.DepositID = p_depositid
+                     WHERE o.DepositID <> d.DepositID AND o.ClientID = d.ClientID AND o.BankAccountID = d.BankAccountID
+                       AND o.IsOpen AND NOT o.IsDeleted AND (NOT COALESCE(p_allowmultiple, false) OR o.UserID = p_userid));
+$$;
+
+-- The columns of Common_Objects.Deposit(row).
+CREATE OR REPLACE FUNCTION payments_deposit_rows()
+RETURNS TABLE (DepositID integer, DepositDate timestamp, ClientID integer, BankAccountID integer, IsOpen boolean,
+               ClientName varchar, AccountName varchar, OpenDate timestamp, UserID integer, DivisionID integer, Amount numeric(19,4), ItemCount integer, ContributorCount integer)
+LANGUAGE sql AS $$
+  SELECT d.DepositID, d.DepositDate, d.ClientID, d.BankAccountID, d.IsOpen, c.ClientName, a.AccountName, d.OpenDate, d.UserID, c.DivisionID,
+         (SELECT COALESCE(sum(i.Amount), 0) FROM DepositItems i WHERE i.DepositID = d.DepositID AND NOT i.IsDeleted),
+         (SELECT count(*) FROM DepositItems i WHERE i.DepositID = d.DepositID AND NOT i.IsDeleted),
+         (SELECT count(DISTINCT i.Payer) FROM DepositItems i WHERE i.DepositID = d.DepositID AND NOT i.IsDeleted)
+  FROM Deposits d LEFT JOIN Clients c ON c.ClientID = d.ClientID LEFT JOIN Accounts a ON a.AccountID = d.BankAccountID
+  WHERE NOT d.IsDeleted;
+$$;
+
+-- frmDepositsViewer: the registers of a client (or of a division's clients, or all); filter 0 open,
+-- 1 closed, 2 all.
+CREATE OR REPLACE FUNCTION LoadDeposits(p_divisionid integer, p_clientid integer, p_filter integer, p_userid integer)
+RETURNS TABLE (DepositID integer, DepositDate timestamp, ClientID integer, BankAccountID integer, IsOpen boolean,
+               ClientName varchar, AccountName varchar, OpenDate timestamp, UserID integer, DivisionID integer, Amount numeric(19,4), ItemCount integer, ContributorCount integer)
+LANGUAGE sql AS $$
+  SELECT * FROM payments_deposit_rows() r
+  WHERE (COALESCE(p_clientid, 0) = 0 OR r.ClientID = p_clientid)
+    AND (COALESCE(p_clientid, 0) <> 0 OR COALESCE(p_divisionid, 0) = 0 OR r.DivisionID = p_divisionid)
+    AND (COALESCE(p_filter, 0) = 2 OR r.IsOpen = (COALESCE(p_filter, 0) = 0))
+  ORDER BY r.ClientName, r.OpenDate DESC, r.DepositID DESC;
+$$;
+
+-- frmSelectOpenDepositRegister: the open registers of a client and bank account.
+CREATE OR REPLACE FUNCTION LoadOpenDepositsForMultiple(p_clientid integer, p_bankaccountid integer)
+RETURNS TABLE (DepositID integer, DepositDate timestamp, ClientID integer, BankAccountID integer, IsOpen boolean,
+               ClientName varchar, AccountName varchar, OpenDate timestamp, UserID integer, DivisionID integer, Amount numeric(19,4), ItemCount integer, ContributorCount integer)
+LANGUAGE sql AS $$
+  SELECT * FROM payments_deposit_rows() r
+  WHERE r.ClientID = p_clientid AND r.BankAccountID = p_bankaccountid AND r.IsOpen
+  ORDER BY r.DepositID;
+$$;
+
+-- frmDepositItems (Add): items removed from the registers of a client and bank account, which
+-- may be put on a register again (Common_Objects.DepositItem(row)).
+CREATE OR REPLACE FUNCTION GetDeletedDepositItems(p_clientid integer, p_bankaccountid integer)
+RETURNS TABLE (DepositItemID integer, DepositID integer, GLTransactionID integer, Amount numeric(19,4), Payer varchar, CheckNumber varchar, DateCreated timestamp)
+LANGUAGE sql AS $$
+  SELECT i.DepositItemID, i.DepositID, i.GLTransactionID, i.Amount, i.Payer, i.CheckNumber, i.DateCreated
+  FROM DepositItems i JOIN Deposits d ON d.DepositID = i.DepositID
+  WHERE i.IsDeleted AND d.ClientID = p_clientid AND d.BankAccountID = p_bankaccountid
+  ORDER BY i.DateCreated, i.DepositItemID;
+$$;
+
+-- frmDepositItems (Add): a removed item back onto a register.
+CREATE OR REPLACE FUNCTION ReopenDepositItem(p_depositid integer, p_deposititemid integer, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE DepositItems SET DepositID = p_depositid, IsDeleted = false, LastModified = LOCALTIMESTAMP, ModifiedBy = p_userid
+  WHERE DepositItemID = p_deposititemid;
+$$;
+
+-- frmDepositItems (Move): an item onto another open register.
+CREATE OR REPLACE FUNCTION MigrateDepositItem(p_deposititemid integer, p_depositid integer, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE DepositItems SET DepositID = p_depositid, LastModified = LOCALTIMESTAMP, ModifiedBy = p_userid
+  WHERE DepositItemID = p_deposititemid;
+$$;
+
+-- frmDepositItems (deposit slip): the bank account's number and routing number, and the client's name.
+CREATE OR REPLACE FUNCTION LoadDepositSlipInfo(p_bankaccountid integer)
+RETURNS TABLE (BankAccountNumber varchar, DepositRoutingNumber varchar, ClientName varchar)
+LANGUAGE sql AS $$
+  SELECT a.BankAccountNumber, b.DepositRoutingNumber, c.ClientName
+  FROM Accounts a LEFT JOIN Banks b ON b.BankID = a.BankID LEFT JOIN Clients c ON c.ClientID = a.ClientID
+  WHERE a.AccountID = p_bankaccountid;
+$$;
+
+-- frmDepositSlipLayouts: the deposit slip layouts (Common_Objects.DepositSlipSetting(row)).
+CREATE OR REPLACE FUNCTION LoadDepositSlipSettings()
+RETURNS SETOF DepositSlipSettings LANGUAGE sql AS $$
+  SELECT * FROM DepositSlipSettings WHERE NOT COALESCE(IsDeleted, false) ORDER BY Name;
+$$;
+
+-- frmSelectItemsForDeposit: a homeowner account's payments not yet on a deposit register.
+CREATE OR REPLACE FUNCTION GetUnitAccountItemsToAddToDeposit(p_unitaccountid integer)
+RETURNS TABLE (ARTransactionID integer, GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), CheckNumber varchar, Description varchar, Payer varchar)
+LANGUAGE sql AS $$
+  SELECT t.ARTransactionID, t.GLTransactionID, t.PostingDate, abs(t.Amount), t.RefNumber, t.Description,
+         (SELECT c.FirstName || ' ' || c.LastName FROM LinkContactToUnitAccount l JOIN Contacts c ON c.ContactID = l.ContactID
+          WHERE l.UnitAccountID = t.UnitAccountID ORDER BY c.ContactID LIMIT 1)
+  FROM ARTransactions t
+  WHERE t.UnitAccountID = p_unitaccountid AND t.PaymentType = 1 AND NOT COALESCE(t.Reversed, false) AND NOT COALESCE(t.IsDeleted, false)
+    AND NOT EXISTS (SELECT 1 FROM DepositItems i WHERE i.GLTransactionID = t.GLTransactionID AND NOT i.IsDeleted)
+  ORDER BY t.PostingDate, t.ARTransactionID;
+$$;
+
+-- PendingDepositsCollection: the date a payment applied to a charge posts on: the later of the
+-- payment's and the charge's dates, and after the last AR closing.
+CREATE OR REPLACE FUNCTION GetCorrectPostingDateForCharge(p_artransactionid integer, p_paymentdate timestamp, p_lastclosingdate timestamp)
+RETURNS TABLE (PostingDate timestamp) LANGUAGE sql AS $$
+  SELECT GREATEST(p_paymentdate,
+                  (SELECT t.PostingDate FROM ARTransactions t WHERE t.ARTransactionID = p_artransactionid),
+                  p_lastclosingdate + interval '1 day');
+$$;
+
+-- frmDepositEntryBatchViewer: the entries of a deposit entry batch (one GL transaction).
+CREATE OR REPLACE FUNCTION LoadDepositEntryBatch(p_gltransactionid integer)
+RETURNS TABLE (Post boolean, TransactionAccount varchar, PostingCode varchar, CostCenter varchar, PostingDate timestamp, RefNumber varchar,
+               Amount numeric(19,4), Description varchar, DepositSlip boolean, Client varchar, Owner varchar, Address varchar, AccountNumber varchar,
+               DebitGLAccount varchar, CreditGLAccount varchar, ClientID integer, ContactID integer, DepositType integer, TAcctID integer,
+               PostingCodeID integer, CostCenterID integer, DebitGLAccountID integer, CreditGLAccountID integer, UnitAccountID integer, RefID integer, Reversed boolean)
+LANGUAGE sql AS $$
+  SELECT false, ta.TAcctName, pc.PostingCode, cc.CostCenterName, t.PostingDate, t.RefNumber, t.Amount, t.Description,
+         EXISTS (SELECT 1 FROM DepositItems i WHERE i.GLTransactionID = t.GLTransactionID AND NOT i.IsDeleted),
+         c.ClientName, (SELECT ct.FirstName || ' ' || ct.LastName FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID
+                         WHERE l.UnitAccountID = t.UnitAccountID ORDER BY ct.ContactID LIMIT 1),
+         u.Address1, ua.AccountNumber, da.AccountName, ca.AccountName, t.ClientID,
+         (SELECT l.ContactID FROM LinkContactToUnitAccount l WHERE l.UnitAccountID = t.UnitAccountID ORDER BY l.ContactID LIMIT 1),
+         t.PaymentType, t.TAcctID, t.PostingCodeID, t.CCID, t.DebitAccountID, t.CreditAccountID, t.UnitAccountID, t.ARTransactionID, COALESCE(t.Reversed, false)
+  FROM ARTransactions t
+  LEFT JOIN Clients c ON c.ClientID = t.ClientID
+  LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  LEFT JOIN TransactionAccounts ta ON ta.TAcctID = t.TAcctID LEFT JOIN PostingCodes pc ON pc.PostingCodeID = t.PostingCodeID
+  LEFT JOIN CostCenters cc ON cc.CostCenterID = t.CCID
+  LEFT JOIN Accounts da ON da.AccountID = t.DebitAccountID LEFT JOIN Accounts ca ON ca.AccountID = t.CreditAccountID
+  WHERE t.GLTransactionID = p_gltransactionid
+  ORDER BY t.ARTransactionID;
+$$;
+
+-- frmDepositEntryBatchViewer: the batch's report, as HTML (empty when the batch has no entries).
+CREATE OR REPLACE FUNCTION GetBatchReport(p_gltransactionid integer)
+RETURNS TABLE (ReportHTML text) LANGUAGE sql AS $$
+  SELECT CASE WHEN count(*) = 0 THEN '' ELSE
+         '<html><body><table><tr><th>Date</th><th>Account</th><th>Reference</th><th>Description</th><th>Amount</th></tr>' ||
+         string_agg('<tr><td>' || to_char(b.PostingDate, 'MM/DD/YYYY') || '</td><td>' || COALESCE(b.AccountNumber, '') || '</td><td>' ||
+                    COALESCE(b.RefNumber, '') || '</td><td>' || COALESCE(b.Description, '') || '</td><td>' || to_char(b.Amount, 'FM999999990.00') || '</td></tr>', '')
+         || '<tr><td colspan="4">Total</td><td>' || to_char(sum(b.Amount), 'FM999999990.00') || '</td></tr></table></body></html>' END
+  FROM LoadDepositEntryBatch(p_gltransactionid) b;
+$$;
+
+-- 089 DepositList: the GL entries into a bank GL account between two dates (a deposit, a debit, shows
+-- as a negative amount, which the report turns), with the home its AR transaction came from.
+CREATE OR REPLACE FUNCTION REPORTS_DepositListing(p_accountid integer, p_startdate timestamp, p_enddate timestamp)
+RETURNS TABLE (GLID integer, PostingDate timestamp, RefNumber varchar, Reversal integer, Amount numeric(19,4), DisplayName varchar, UnitNumber varchar, LotNumber integer)
+LANGUAGE sql AS $$
+  SELECT g.GLID, g.PostingDate, t.RefNumber, CASE WHEN COALESCE(t.ReversalID, 0) <> 0 THEN 1 ELSE 0 END,
+         CASE WHEN g.Debit THEN -g.Amount ELSE g.Amount END,
+         COALESCE(payments_owner_name(t.UnitAccountID), g.Description), u.UnitNumber, u.LotNumber
+  FROM GeneralLedger g
+  LEFT JOIN LATERAL (SELECT x.* FROM ARTransactions x WHERE x.GLTransactionID = g.TransactionID ORDER BY x.ARTransactionID LIMIT 1) t ON true
+  LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  WHERE g.AccountID = p_accountid AND g.PostingDate BETWEEN p_startdate AND p_enddate AND NOT COALESCE(g.IsDeleted, false)
+  ORDER BY g.PostingDate, g.GLID;
+$$;
+
+-- 089 SecurityDepositReport: each homeowner account's security deposit balance (security-deposit
+-- transaction accounts) as of a date.
+CREATE OR REPLACE FUNCTION REPORT_SecurityDeposits(p_clientid integer, p_asofdate timestamp)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, DisplayName varchar, Address1 varchar, IsCurrent boolean, IsPrimary boolean, SecDepBalance numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT ua.UnitAccountID, ua.AccountNumber,
+         (SELECT ct.FirstName || ' ' || ct.LastName FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID
+          WHERE l.UnitAccountID = ua.UnitAccountID ORDER BY ct.ContactID LIMIT 1),
+         u.Address1, NOT ua.IsDeleted, true, sum(t.Amount)
+  FROM ARTransactions t JOIN TransactionAccounts ta ON ta.TAcctID = t.TAcctID AND COALESCE(ta.SecDeposit, false)
+  JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  WHERE t.ClientID = p_clientid AND t.PostingDate <= p_asofdate AND NOT COALESCE(t.IsDeleted, false)
+  GROUP BY ua.UnitAccountID, ua.AccountNumber, u.Address1, ua.IsDeleted
+  HAVING sum(t.Amount) <> 0
+  ORDER BY ua.AccountNumber;
+$$;
+
+-- ===================================================================== lockbox import (019) and validation file (070)
+
+-- 019 frmDefaultImports / frmDataMapperLockbox: the saved import definitions of an import type.
+CREATE OR REPLACE FUNCTION GetDefaultImportDefinitions(p_importtypeid integer)
+RETURNS TABLE (ImportDefinitionID integer, ImportTypeID integer, DefinitionName varchar, DefinitionBlob bytea)
+LANGUAGE sql AS $$
+  SELECT d.ImportDefinitionID, d.ImportTypeID, d.DefinitionName, d.DefinitionBlob FROM DefaultImportDefinitions d
+  WHERE d.ImportTypeID = p_importtypeid ORDER BY d.DefinitionName;
+$$;
+
+-- 019 frmDefaultImports: a new default definition (its document is uploaded after); output NewID.
+CREATE OR REPLACE FUNCTION SaveDefaultImportDefinition(p_importtypeid integer, p_name varchar)
+RETURNS TABLE (NewID integer) LANGUAGE sql AS $$
+  INSERT INTO DefaultImportDefinitions (ImportTypeID, DefinitionName) VALUES (p_importtypeid, p_name) RETURNING ImportDefinitionID;
+$$;
+
+-- 019 frmDefaultImports (Delete).
+CREATE OR REPLACE FUNCTION DeleteDefaultImportDefinitions(p_importdefinitionid integer)
+RETURNS void LANGUAGE sql AS $$
+  DELETE FROM DefaultImportDefinitions WHERE ImportDefinitionID = p_importdefinitionid;
+$$;
+
+-- 019 Import: a client's account number setting, AR basis and whether addresses extend to units (outputs).
+CREATE OR REPLACE FUNCTION GetClientImportDetail(p_clientid integer)
+RETURNS TABLE (AcctSetting integer, ARBasis integer, ExtendAddressToUnits integer) LANGUAGE sql AS $$
+  SELECT COALESCE(c.AccountNumberSetting, 0), COALESCE(c.ARBasis, 0), CASE WHEN COALESCE(c.ExtendAddressToUnits, false) THEN 1 ELSE 0 END
+  FROM Clients c WHERE c.ClientID = p_clientid;
+$$;
+
+-- The bank GL account and bank of a lockbox code (the lockbox payment posting code's debit account).
+CREATE OR REPLACE FUNCTION payments_lockbox_codes()
+RETURNS TABLE (PostingCodeID integer, ClientID integer, LockboxCode varchar, PostingCode varchar, TAcctID integer, AccountID integer, BankID integer)
+LANGUAGE sql AS $$
+  SELECT pc.PostingCodeID, pc.ClientID, pc.LockboxCode, pc.PostingCode,
+         COALESCE(pc.TAcctID, (SELECT l.TAcctID FROM LinkClientToTransactionAccount l WHERE l.ClientID = pc.ClientID AND NOT COALESCE(l.IsDeleted, false)
+                               ORDER BY COALESCE(l.IsDefault, false) DESC, l.TAcctID LIMIT 1)),
+         pc.DebitGLAcctID, a.BankID
+  FROM PostingCodes pc LEFT JOIN Accounts a ON a.AccountID = pc.DebitGLAcctID
+  WHERE COALESCE(pc.LockBoxFlag, false) AND COALESCE(pc.LockboxCode, '') <> '' AND NOT COALESCE(pc.IsDeleted, false);
+$$;
+
+-- The homeowner account an account number names (current number, or a prior one when asked).
+CREATE OR REPLACE FUNCTION payments_unitaccount_by_number(p_clientid integer, p_accountnumber varchar, p_useprior boolean)
+RETURNS integer LANGUAGE sql AS $$
+  SELECT ua.UnitAccountID FROM UnitAccounts ua
+  WHERE ua.ClientID = p_clientid AND NOT ua.IsDeleted
+    AND (ua.AccountNumber = p_accountnumber OR (COALESCE(p_useprior, false) AND ua.PriorAccountNumber = p_accountnumber))
+  ORDER BY (ua.AccountNumber = p_accountnumber) DESC, ua.UnitAccountID LIMIT 1;
+$$;
+
+-- The first owner's name of a homeowner account.
+CREATE OR REPLACE FUNCTION payments_owner_name(p_unitaccountid integer)
+RETURNS varchar LANGUAGE sql AS $$
+  SELECT (COALESCE(c.FirstName || ' ', '') || COALESCE(c.LastName, ''))::varchar FROM LinkContactToUnitAccount l JOIN Contacts c ON c.ContactID = l.ContactID
+  WHERE l.UnitAccountID = p_unitaccountid ORDER BY c.ContactID LIMIT 1;
+$$;
+
+-- 070 AutomatedBankingIntegration.GetLockboxExtraData: where a lockbox payment of an account
+-- number under a lockbox code posts (homeowner account, posting code, transaction account).
+CREATE OR REPLACE FUNCTION LoadPostingInfoByAcctNumAndLockboxCode(p_accountnumber varchar, p_lockboxcode varchar, p_useprior boolean)
+RETURNS TABLE (UnitAccountID integer, Description varchar, PostingCodeID integer, GroupID integer, ClientID integer, ClientName varchar, TAcctID integer, DisplayName varchar)
+LANGUAGE sql AS $$
+  SELECT ua.UnitAccountID, lc.PostingCode, lc.PostingCodeID, ua.GroupID, lc.ClientID, c.ClientName, lc.TAcctID, payments_owner_name(ua.UnitAccountID)
+  FROM payments_lockbox_codes() lc JOIN Clients c ON c.ClientID = lc.ClientID
+  JOIN UnitAccounts ua ON ua.UnitAccountID = payments_unitaccount_by_number(lc.ClientID, p_accountnumber, p_useprior)
+  WHERE lc.LockboxCode = p_lockboxcode
+  LIMIT 1;
+$$;
+
+-- 070 LockboxValidationFile / ACH: each client's lockbox payment posting codes.
+CREATE OR REPLACE FUNCTION GetValidationPostingCodes()
+RETURNS TABLE (PostingCodeID integer, ClientID integer, LockboxCode varchar, BankID integer, TAcctID integer)
+LANGUAGE sql AS $$
+  SELECT lc.PostingCodeID, lc.ClientID, lc.LockboxCode, lc.BankID, lc.TAcctID FROM payments_lockbox_codes() lc ORDER BY lc.ClientID, lc.PostingCodeID;
+$$;
+
+-- 070 LockboxValidationFile / Telmevia frmMain: the lockbox payment posting codes on a bank's accounts.
+CREATE OR REPLACE FUNCTION GetValidationPostingCodesByBank(p_bankid integer)
+RETURNS TABLE (PostingCodeID integer, ClientID integer, LockboxCode varchar, BankID integer, TAcctID integer)
+LANGUAGE sql AS $$
+  SELECT g.* FROM GetValidationPostingCodes() g WHERE g.BankID = p_bankid;
+$$;
+
+-- 070 LockboxValidationFile (XML output): how often each homeowner account is billed.
+CREATE OR REPLACE FUNCTION GetValidationFrequency()
+RETURNS TABLE (UnitAccountID integer, Frequency integer) LANGUAGE sql AS $$
+  SELECT b.UnitAccountID, min(b.Frequency) FROM BillingRecords b WHERE NOT COALESCE(b.IsDeleted, false) GROUP BY b.UnitAccountID;
+$$;
+
+-- 070 LockboxValidationFile (XML output): a client's billing records.
+CREATE OR REPLACE FUNCTION GetValidationBillingRecords(p_clientid integer)
+RETURNS TABLE (BillingRecordID integer, UnitAccountID integer, PostingCodeID integer, TAcctID integer, Amount numeric(19,4), Frequency integer, StartDate timestamp, EndDate timestamp, CalcType integer)
+LANGUAGE sql AS $$
+  SELECT b.BillingRecordID, b.UnitAccountID, b.PostingCodeID, b.TAcctID, b.Amount, b.Frequency, b.StartDate, b.EndDate, b.CalcType
+  FROM BillingRecords b JOIN UnitAccounts ua ON ua.UnitAccountID = b.UnitAccountID
+  WHERE ua.ClientID = p_clientid AND NOT COALESCE(b.IsDeleted, false) ORDER BY b.UnitAccountID, b.BillingRecordID;
+$$;
+
+-- 070 LockboxValidationFile: a client's transaction accounts, the default first.
+CREATE OR REPLACE FUNCTION LoadClientValidationTransactionAccounts(p_clientid integer)
+RETURNS TABLE (ClientID integer, SystemTAcctID integer, TAcctID integer, TAcctName varchar)
+LANGUAGE sql AS $$
+  SELECT l.ClientID, ta.TAcctID, ta.TAcctID, ta.TAcctName
+  FROM LinkClientToTransactionAccount l JOIN TransactionAccounts ta ON ta.TAcctID = l.TAcctID
+  WHERE l.ClientID = p_clientid AND NOT COALESCE(l.IsDeleted, false) AND NOT COALESCE(ta.IsDeleted, false)
+  ORDER BY COALESCE(l.IsDefault, false) DESC, ta.TAcctID;
+$$;
+
+-- 070 LockboxValidationFile: one row per homeowner account of a client with its owners, address,
+-- lockbox code (of the given posting code) and balance; prior owners only when asked.
+CREATE OR REPLACE FUNCTION payments_validation_rows(p_clientid integer, p_postingcodeid integer, p_prior boolean)
+RETURNS TABLE (ClientID integer, ClientName varchar, BankID integer, UnitAccountID integer, UnitID integer, GroupID integer, ContactID integer,
+               AccountNumber varchar, PriorAccountNumber varchar, AccountNumber2 varchar, LockBoxID varchar, LockboxCode varchar,
+               Entity varchar, DisplayName varchar, FirstName1 varchar, LastName1 varchar, FirstName2 varchar, LastName2 varchar, Email varchar,
+               UnitNumber varchar, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar, Country varchar,
+               MailingAddress varchar, MailingAddress2 varchar, MailingUnitNumber varchar, MailingCity varchar, MailingState varchar, MailingZip varchar, MailingCountry varchar,
+               Balance numeric(19,4), NextDuesAmount numeric(19,4), Hold boolean, TAcctID integer, AccountNumbersRun integer)
+LANGUAGE sql AS $$
+  SELECT ua.ClientID, c.ClientName, lc.BankID, ua.UnitAccountID, ua.UnitID, ua.GroupID, c1.ContactID,
+         ua.AccountNumber, ua.PriorAccountNumber, ua.AccountNumber2, lc.LockboxCode, lc.LockboxCode,
+         NULL::varchar, payments_owner_name(ua.UnitAccountID), c1.FirstName, c1.LastName, c2.FirstName, c2.LastName, NULL::varchar,
+         u.UnitNumber, u.Address1, u.Address2, u.City, u.State, u.ZipCode, 'USA',
+         u.Address1, u.Address2, u.UnitNumber, u.City, u.State, u.ZipCode, 'USA',
+         COALESCE((SELECT sum(t.Amount) FROM ARTransactions t WHERE t.UnitAccountID = ua.UnitAccountID AND NOT COALESCE(t.IsDeleted, false)), 0),
+         COALESCE((SELECT sum(b.Amount) FROM BillingRecords b WHERE b.UnitAccountID = ua.UnitAccountID AND NOT COALESCE(b.IsDeleted, false)), 0),
+         false, lc.TAcctID, 0
+  FROM UnitAccounts ua JOIN Clients c ON c.ClientID = ua.ClientID
+  LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  LEFT JOIN payments_lockbox_codes() lc ON lc.PostingCodeID = p_postingcodeid
+  LEFT JOIN LATERAL (SELECT ct.* FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID WHERE l.UnitAccountID = ua.UnitAccountID ORDER BY ct.ContactID LIMIT 1) c1 ON true
+  LEFT JOIN LATERAL (SELECT ct.* FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID WHERE l.UnitAccountID = ua.UnitAccountID ORDER BY ct.ContactID OFFSET 1 LIMIT 1) c2 ON true
+  WHERE ua.ClientID = p_clientid AND NOT ua.IsDeleted AND COALESCE(ua.IsCurrent, true) <> COALESCE(p_prior, false)
+  ORDER BY ua.AccountNumber;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadLockboxVerificationDataByClient(p_clientid integer, p_postingcodeid integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, BankID integer, UnitAccountID integer, UnitID integer, GroupID integer, ContactID integer,
+               AccountNumber varchar, PriorAccountNumber varchar, AccountNumber2 varchar, LockBoxID varchar, LockboxCode varchar,
+               Entity varchar, DisplayName varchar, FirstName1 varchar, LastName1 varchar, FirstName2 varchar, LastName2 varchar, Email varchar,
+               UnitNumber varchar, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar, Country varchar,
+               MailingAddress varchar, MailingAddress2 varchar, MailingUnitNumber varchar, MailingCity varchar, MailingState varchar, MailingZip varchar, MailingCountry varchar,
+               Balance numeric(19,4), NextDuesAmount numeric(19,4), Hold boolean, TAcctID integer, AccountNumbersRun integer)
+LANGUAGE sql AS $$ SELECT * FROM payments_validation_rows(p_clientid, p_postingcodeid, false) $$;
+
+-- 070 LockboxValidationFile (custom output): prior owners' accounts that still owe.
+CREATE OR REPLACE FUNCTION LoadLockboxVerificationDataByClient_PriorOwnersWithBalanceOnly(p_clientid integer, p_postingcodeid integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, BankID integer, UnitAccountID integer, UnitID integer, GroupID integer, ContactID integer,
+               AccountNumber varchar, PriorAccountNumber varchar, AccountNumber2 varchar, LockBoxID varchar, LockboxCode varchar,
+               Entity varchar, DisplayName varchar, FirstName1 varchar, LastName1 varchar, FirstName2 varchar, LastName2 varchar, Email varchar,
+               UnitNumber varchar, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar, Country varchar,
+               MailingAddress varchar, MailingAddress2 varchar, MailingUnitNumber varchar, MailingCity varchar, MailingState varchar, MailingZip varchar, MailingCountry varchar,
+               Balance numeric(19,4), NextDuesAmount numeric(19,4), Hold boolean, TAcctID integer, AccountNumbersRun integer)
+LANGUAGE sql AS $$ SELECT * FROM payments_validation_rows(p_clientid, p_postingcodeid, true) r WHERE r.Balance > 0 $$;
+
+-- frmGroupLockboxSettings: a group's lockbox codes (GroupLockboxSetting(row)).
+CREATE OR REPLACE FUNCTION LoadGroupLockboxCodes(p_groupid integer)
+RETURNS TABLE (GroupID integer, ClientID integer, PostingCodeID integer, LockboxCode varchar, PostingCode varchar)
+LANGUAGE sql AS $$
+  SELECT g.GroupID, g.ClientID, lc.PostingCodeID, lc.LockboxCode, lc.PostingCode
+  FROM Groups g JOIN payments_lockbox_codes() lc ON lc.ClientID = g.ClientID WHERE g.GroupID = p_groupid ORDER BY lc.LockboxCode;
+$$;
+
+-- 070 AutomatedBankingIntegration.IsValidBankID: 0 invalid, 1 a lockbox bank.
+CREATE OR REPLACE FUNCTION GetIsValidLockboxBank(p_bankid integer)
+RETURNS TABLE (BankValidType integer) LANGUAGE sql AS $$
+  SELECT CASE WHEN EXISTS (SELECT 1 FROM Banks b WHERE b.BankID = p_bankid AND NOT COALESCE(b.IsDeleted, false))
+              AND EXISTS (SELECT 1 FROM payments_lockbox_codes() lc WHERE lc.BankID = p_bankid) THEN 1 ELSE 0 END;
+$$;
+
+-- 070 CaliberGatewayPayLease: the bank and bank account a lockbox code deposits into.
+CREATE OR REPLACE FUNCTION GetBankDetailsFromLockboxCode(p_lockboxcode varchar)
+RETURNS TABLE (Name varchar, BankAccountType varchar, RoutingNumber varchar, BankAccountNumber varchar)
+LANGUAGE sql AS $$
+  SELECT b.Name, 'Checking'::varchar, b.RoutingNumber, a.BankAccountNumber
+  FROM payments_lockbox_codes() lc JOIN Accounts a ON a.AccountID = lc.AccountID LEFT JOIN Banks b ON b.BankID = a.BankID
+  WHERE lc.LockboxCode = p_lockboxcode;
+$$;
+
+-- ===================================================================== application of payments
+
+-- Each AR transaction with what is still open of it: a charge's amount less what was applied to
+-- it, a payment's (negative) amount plus what of it was applied; reversed and deleted ones left out.
+CREATE OR REPLACE FUNCTION payments_open_items()
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), OpenAmount numeric(19,4), Description varchar, RefNumber varchar,
+               Precedence integer, DebitGLAccountID integer, CreditGLAccountID integer, ARBasis integer, IsInterest boolean, IsCurrent boolean,
+               LastApplicationReversal timestamp)
+LANGUAGE sql AS $$
+  SELECT t.ARTransactionID, t.ClientID, t.UnitAccountID, t.TAcctID, t.PostingCodeID, COALESCE(t.CCID, pc.CostCenterID), t.GLTransactionID, t.PostingDate, t.Amount,
+         t.Amount - CASE WHEN t.Amount >= 0
+                         THEN COALESCE((SELECT sum(a.Amount) FROM AppliedPayments a WHERE a.ARTransChargeID = t.ARTransactionID AND NOT COALESCE(a.IsDeleted, false)), 0)
+                         ELSE -COALESCE((SELECT sum(a.Amount) FROM AppliedPayments a WHERE a.ARTransPaymentID = t.ARTransactionID AND NOT COALESCE(a.IsDeleted, false)), 0) END,
+         t.Description, t.RefNumber, COALESCE(pc.Precedence, 0), COALESCE(t.DebitAccountID, pc.DebitGLAcctID), COALESCE(t.CreditAccountID, pc.CreditGLAcctID),
+         COALESCE(t.ARBasis, c.ARBasis), COALESCE(t.IsInterest, false), COALESCE(ua.IsCurrent, true), NULL::timestamp
+  FROM ARTransactions t LEFT JOIN PostingCodes pc ON pc.PostingCodeID = t.PostingCodeID
+  LEFT JOIN Clients c ON c.ClientID = t.ClientID LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID
+  WHERE NOT COALESCE(t.Reversed, false) AND NOT COALESCE(t.IsDeleted, false) AND COALESCE(t.ReversalID, 0) = 0;
+$$;
+
+-- 070 ARAutomation: open payments (Amount: what is left to apply, negative) of a homeowner account,
+-- a client, or one payment.
+CREATE OR REPLACE FUNCTION payments_open_payments(p_clientid integer, p_unitaccountid integer, p_artransactionid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), PaymentCreditGLAccountID integer, ARBasis integer, LastApplicationReversal timestamp)
+LANGUAGE sql AS $$
+  SELECT o.ARTransactionID, o.ClientID, o.UnitAccountID, o.TAcctID, o.PostingCodeID, o.CostCenterID, o.GLTransactionID, o.PostingDate, o.OpenAmount,
+         o.DebitGLAccountID, o.ARBasis, o.LastApplicationReversal
+  FROM payments_open_items() o
+  WHERE o.Amount < 0 AND o.OpenAmount < 0
+    AND (p_clientid IS NULL OR o.ClientID = p_clientid) AND (p_unitaccountid IS NULL OR o.UnitAccountID = p_unitaccountid)
+    AND (p_artransactionid IS NULL OR o.ARTransactionID = p_artransactionid)
+  ORDER BY o.PostingDate, o.ARTransactionID;
+$$;
+
+-- 070 ARAutomation: open charges (Amount: what is still owed) that payments apply to.
+CREATE OR REPLACE FUNCTION payments_open_debits(p_clientid integer, p_unitaccountid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), Precedence integer, ChargeDebitGLAccountID integer, ChargeCreditGLAccountID integer,
+               DebitGLAccountID integer, CreditGLAccountID integer, LastApplicationReversal timestamp)
+LANGUAGE sql AS $$
+  SELECT o.ARTransactionID, o.ClientID, o.UnitAccountID, o.TAcctID, o.PostingCodeID, o.CostCenterID, o.GLTransactionID, o.PostingDate, o.OpenAmount,
+         o.Precedence, o.DebitGLAccountID, o.CreditGLAccountID, o.DebitGLAccountID, o.CreditGLAccountID, o.LastApplicationReversal
+  FROM payments_open_items() o
+  WHERE o.Amount > 0 AND o.OpenAmount > 0
+    AND (p_clientid IS NULL OR o.ClientID = p_clientid) AND (p_unitaccountid IS NULL OR o.UnitAccountID = p_unitaccountid)
+  ORDER BY o.PostingDate, o.Precedence, o.ARTransactionID;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadUnitAccountPayments(p_unitaccountid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), PaymentCreditGLAccountID integer, ARBasis integer, LastApplicationReversal timestamp)
+LANGUAGE sql AS $$ SELECT * FROM payments_open_payments(NULL, p_unitaccountid, NULL) $$;
+
+CREATE OR REPLACE FUNCTION LoadUnitAccountPaymentsByClient(p_clientid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), PaymentCreditGLAccountID integer, ARBasis integer, LastApplicationReversal timestamp)
+LANGUAGE sql AS $$ SELECT * FROM payments_open_payments(p_clientid, NULL, NULL) $$;
+
+CREATE OR REPLACE FUNCTION LoadUnitAccountPaymentsByClientByARTID(p_clientid integer, p_artransactionid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), PaymentCreditGLAccountID integer, ARBasis integer, LastApplicationReversal timestamp)
+LANGUAGE sql AS $$ SELECT * FROM payments_open_payments(p_clientid, NULL, p_artransactionid) $$;
+
+CREATE OR REPLACE FUNCTION LoadUnitAccountAutoApplyDebits(p_unitaccountid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), Precedence integer, ChargeDebitGLAccountID integer, ChargeCreditGLAccountID integer,
+               DebitGLAccountID integer, CreditGLAccountID integer, LastApplicationReversal timestamp)
+LANGUAGE sql AS $$ SELECT * FROM payments_open_debits(NULL, p_unitaccountid) $$;
+
+CREATE OR REPLACE FUNCTION LoadUnitAccountAutoApplyDebitsByClient(p_clientid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), Precedence integer, ChargeDebitGLAccountID integer, ChargeCreditGLAccountID integer,
+               DebitGLAccountID integer, CreditGLAccountID integer, LastApplicationReversal timestamp)
+LANGUAGE sql AS $$ SELECT * FROM payments_open_debits(p_clientid, NULL) $$;
+
+CREATE OR REPLACE FUNCTION LoadUnitAccountAutoApplyDebitsByUnitAccount(p_clientid integer, p_unitaccountid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), Precedence integer, ChargeDebitGLAccountID integer, ChargeCreditGLAccountID integer,
+               DebitGLAccountID integer, CreditGLAccountID integer, LastApplicationReversal timestamp)
+LANGUAGE sql AS $$ SELECT * FROM payments_open_debits(p_clientid, p_unitaccountid) $$;
+
+-- 070 ARAutomation (lockbox split): a homeowner account's open charges.
+CREATE OR REPLACE FUNCTION LoadOpenChargesByUnitAccount(p_unitaccountid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), Precedence integer, ChargeDebitGLAccountID integer, ChargeCreditGLAccountID integer,
+               DebitGLAccountID integer, CreditGLAccountID integer, LastApplicationReversal timestamp)
+LANGUAGE sql AS $$ SELECT * FROM payments_open_debits(NULL, p_unitaccountid) $$;
+
+-- 070 ARAutomation: the posting codes (PostingCode(row)) of a client that payments apply by.
+CREATE OR REPLACE FUNCTION LoadApplyPaymentsPostingCodes(p_clientid integer)
+RETURNS SETOF PostingCodes LANGUAGE sql AS $$
+  SELECT * FROM PostingCodes WHERE ClientID = p_clientid AND NOT COALESCE(IsDeleted, false) ORDER BY Precedence, PostingCodeID;
+$$;
+
+-- 070 ACHPostingProcess: a client's primary payment posting code (PostingCode(row)).
+CREATE OR REPLACE FUNCTION LoadPrimaryPaymentPostingCodeForClient(p_clientid integer)
+RETURNS SETOF PostingCodes LANGUAGE sql AS $$
+  SELECT * FROM PostingCodes WHERE ClientID = p_clientid AND Type = 1 AND NOT COALESCE(IsDeleted, false)
+  ORDER BY COALESCE(IsPrimaryPayment, false) DESC, COALESCE(LockBoxFlag, false) DESC, PostingCodeID LIMIT 1;
+$$;
+
+-- 070 ARAutomation (rental owners): the rents-received posting codes, of all clients or one.
+CREATE OR REPLACE FUNCTION LoadRentalGroupRentPostingCodes()
+RETURNS SETOF PostingCodes LANGUAGE sql AS $$
+  SELECT * FROM PostingCodes WHERE COALESCE(RentsReceivedType, false) AND NOT COALESCE(IsDeleted, false) ORDER BY ClientID, PostingCodeID;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadRentalGroupRentPostingCodesByClient(p_clientid integer)
+RETURNS SETOF PostingCodes LANGUAGE sql AS $$
+  SELECT * FROM LoadRentalGroupRentPostingCodes() WHERE ClientID = p_clientid;
+$$;
+
+-- 070 ARAutomation: the rents applied on a rental homeowner account that are still to be passed
+-- on to its owner.
+CREATE OR REPLACE FUNCTION GetDataForRentalOwnerTransactions(p_unitaccountid integer, p_clientid integer)
+RETURNS TABLE (ID integer, ARTransactionID integer, ClientID integer, UnitAccountID integer, GroupID integer, CostCenterID integer, PostingCodeID integer,
+               TAcctID integer, Amount numeric(19,4), ARBasis integer, ApplicationDate timestamp, RentalIdentifier varchar)
+LANGUAGE sql AS $$
+  SELECT a.ID, t.ARTransactionID, t.ClientID, t.UnitAccountID, ua.GroupID, t.CCID, t.PostingCodeID, t.TAcctID, a.Amount, COALESCE(t.ARBasis, 0), a.PostingDate, ua.RentalIdentifier
+  FROM AppliedPayments a JOIN ARTransactions t ON t.ARTransactionID = a.ARTransChargeID
+  JOIN PostingCodes pc ON pc.PostingCodeID = t.PostingCodeID AND COALESCE(pc.RentsReceivedType, false)
+  JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID
+  WHERE NOT COALESCE(a.IsDeleted, false) AND a.RentalARTransactionID IS NULL
+    AND (COALESCE(p_unitaccountid, 0) = 0 OR t.UnitAccountID = p_unitaccountid) AND (COALESCE(p_clientid, 0) = 0 OR t.ClientID = p_clientid)
+  ORDER BY a.ID;
+$$;
+
+-- 070 ARAutomation: a client's AR accounting basis (0 accrual, 1 cash).
+CREATE OR REPLACE FUNCTION GetARAccountingBasisForClient(p_clientid integer)
+RETURNS TABLE (ARBasis integer) LANGUAGE sql AS $$
+  SELECT COALESCE((SELECT c.ARBasis FROM Clients c WHERE c.ClientID = p_clientid), 0);
+$$;
+
+-- 070 ARAutomation (lockbox split): a new number linking the parts of one split payment.
+CREATE SEQUENCE IF NOT EXISTS payments_splitlink_seq;
+CREATE OR REPLACE FUNCTION GetNextSplitLinkID()
+RETURNS TABLE (SplitLinkID integer) LANGUAGE sql AS $$
+  SELECT GREATEST(nextval('payments_splitlink_seq')::integer, COALESCE((SELECT max(t.SplitLinkID) + 1 FROM ARTransactions t), 1));
+$$;
+
+-- 070 ARAutomation (clean-up after applying): where more was applied to a charge or from a payment
+-- than it holds, the latest applications are cut back; the cut rows take the given batch number.
+CREATE OR REPLACE FUNCTION DIAG_FixOverApplicationsByClient(p_clientid integer, p_batch integer)
+RETURNS void LANGUAGE plpgsql AS $$
+DECLARE r record; ap record; excess numeric(19,4);
+BEGIN
+  FOR r IN SELECT o.ARTransactionID, o.Amount, o.OpenAmount FROM payments_open_items() o
+           WHERE o.ClientID = p_clientid AND ((o.Amount > 0 AND o.OpenAmount < 0) OR (o.Amount < 0 AND o.OpenAmount > 0)) LOOP
+    excess := abs(r.OpenAmount);
+    FOR ap IN SELECT x.ID, x.Amount FROM AppliedPayments x WHERE NOT COALESCE(x.IsDeleted, false) AND x.Amount > 0
+                AND ((r.Amount > 0 AND x.ARTransChargeID = r.ARTransactionID) OR (r.Amount < 0 AND x.ARTransPaymentID = r.ARTransactionID))
+              ORDER BY x.PostingDate DESC, x.ID DESC LOOP
+      EXIT WHEN excess <= 0;
+      UPDATE AppliedPayments SET Amount = ap.Amount - LEAST(ap.Amount, excess), IsDeleted = (ap.Amount <= excess) WHERE ID = ap.ID;
+      excess := excess - LEAST(ap.Amount, excess);
+    END LOOP;
+  END LOOP;
+END $$;
+
+-- frmRefund: a homeowner account's payments on a transaction account that are not all applied
+-- (ARTransaction(row, 1) with Applied).
+CREATE OR REPLACE FUNCTION LoadUnappliedPayments(p_tacctid integer, p_unitaccountid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, PostingCode varchar, CCID integer, CostCenterID integer,
+               GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), Description varchar, RefNumber varchar, PaymentType integer, Applied numeric(19,4),
+               Reversed boolean, ReversalID integer, BatchID integer, Source integer, ARBasis integer, DateCreated timestamp)
+LANGUAGE sql AS $$
+  SELECT t.ARTransactionID, t.ClientID, t.UnitAccountID, t.TAcctID, t.PostingCodeID, pc.PostingCode, t.CCID, t.CCID, t.GLTransactionID, t.PostingDate, t.Amount,
+         t.Description, t.RefNumber, t.PaymentType, o.OpenAmount - t.Amount, COALESCE(t.Reversed, false), t.ReversalID, t.BatchID, t.Source, t.ARBasis, t.DateCreated
+  FROM payments_open_items() o JOIN ARTransactions t ON t.ARTransactionID = o.ARTransactionID LEFT JOIN PostingCodes pc ON pc.PostingCodeID = t.PostingCodeID
+  WHERE o.UnitAccountID = p_unitaccountid AND (COALESCE(p_tacctid, 0) = 0 OR o.TAcctID = p_tacctid) AND o.Amount < 0 AND o.OpenAmount < 0
+  ORDER BY t.PostingDate, t.ARTransactionID;
+$$;
+
+-- ===================================================================== homeowner ACH and positive pay
+
+-- frmACHDefinitions: the ACH definitions of a homeowner account (ACHDefinition(row)).
+CREATE OR REPLACE FUNCTION LoadACHDefinitions(p_unitaccountid integer)
+RETURNS TABLE (ACHDefinitionID integer, UnitAccountID integer, Name varchar, ContactID integer, AccountType integer, RoutingNumber varchar, AccountNumber varchar,
+               IsActive boolean, BankName varchar, IsApiUser boolean, UserName varchar, CreatedBy integer)
+LANGUAGE sql AS $$
+  SELECT d.ACHDefID, d.UnitAccountID, COALESCE(d.Name, d.NameOnAccount), d.ContactID, d.AccountType, d.RoutingNumber, d.AccountNumber, COALESCE(d.IsActive, true),
+         d.BankName, COALESCE(d.IsApiUser, false), d.UserName, d.CreatedBy
+  FROM ACHDefinitions d WHERE d.UnitAccountID = p_unitaccountid AND NOT COALESCE(d.IsDeleted, false) ORDER BY 3, d.ACHDefID;
+$$;
+
+-- frmACHDefinitions (Delete): the definition and its payment plans leave the lists.
+CREATE OR REPLACE FUNCTION DeleteACHDefinition(p_achdefinitionid integer, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE ACHPaymentPlans SET IsDeleted = true, IsActive = false WHERE ACHDefID = p_achdefinitionid;
+  UPDATE ACHDefinitions SET IsDeleted = true, IsActive = false, LastModified = LOCALTIMESTAMP, ModifiedBy = p_userid WHERE ACHDefID = p_achdefinitionid;
+$$;
+
+-- frmRefund: how many active ACH definitions a homeowner account has.
+CREATE OR REPLACE FUNCTION UnitAccountACHCount(p_unitaccountid integer)
+RETURNS TABLE (ACHCount integer) LANGUAGE sql AS $$
+  SELECT count(*)::integer FROM ACHDefinitions d WHERE d.UnitAccountID = p_unitaccountid AND COALESCE(d.IsActive, true) AND NOT COALESCE(d.IsDeleted, false);
+$$;
+
+-- frmDXACHPaymentPlan: the transaction accounts a client's ACH payment plans may pay.
+CREATE OR REPLACE FUNCTION LoadClientACHTransactionAccounts(p_clientid integer)
+RETURNS TABLE (TAcctID integer, TAcctName varchar, ClientID integer)
+LANGUAGE sql AS $$
+  SELECT ta.TAcctID, ta.TAcctName, l.ClientID
+  FROM LinkClientToTransactionAccount l JOIN TransactionAccounts ta ON ta.TAcctID = l.TAcctID
+  WHERE l.ClientID = p_clientid AND NOT COALESCE(l.IsDeleted, false) AND NOT COALESCE(ta.IsDeleted, false) ORDER BY ta.TAcctID;
+$$;
+
+-- 070 ClientCouponOutput: the homeowner accounts of a client on active ACH on a date (left off coupons).
+CREATE OR REPLACE FUNCTION LoadClientACHDefinitions(p_clientid integer, p_validdate timestamp)
+RETURNS TABLE (UnitAccountID integer, ACHDefinitionID integer, ACHPaymentPlanID integer, PostingCodeID integer, TAcctID integer)
+LANGUAGE sql AS $$
+  SELECT d.UnitAccountID, d.ACHDefID, p.PaymentPlanID, p.PostingCodeID, p.TAcctID
+  FROM ACHDefinitions d JOIN UnitAccounts ua ON ua.UnitAccountID = d.UnitAccountID
+  JOIN ACHPaymentPlans p ON p.ACHDefID = d.ACHDefID AND COALESCE(p.IsActive, true) AND NOT COALESCE(p.IsDeleted, false)
+  WHERE ua.ClientID = p_clientid AND COALESCE(d.IsActive, true) AND NOT COALESCE(d.IsDeleted, false)
+    AND (p_validdate IS NULL OR (COALESCE(p.StartDate, p_validdate) <= p_validdate AND COALESCE(p.EndDate, p_validdate) >= p_validdate))
+  ORDER BY d.UnitAccountID;
+$$;
+
+-- 070 ACHFileGeneration: a client's homeowner accounts with their open balance by transaction
+-- account and posting code up to the ACH date.
+CREATE OR REPLACE FUNCTION GetACHOpenBalancesByClient(p_clientid integer, p_enddate timestamp)
+RETURNS TABLE (ARTransactionID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer, PostingDate timestamp, Amount numeric(19,4), Balance numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT d.ARTransactionID, d.UnitAccountID, d.TAcctID, d.PostingCodeID, d.CostCenterID, d.PostingDate, d.Amount, d.Amount
+  FROM payments_open_debits(p_clientid, NULL) d WHERE p_enddate IS NULL OR d.PostingDate <= p_enddate
+  ORDER BY d.UnitAccountID, d.Precedence, d.PostingDate;
+$$;
+
+-- 070 ACHPostingProcess: the open balances of the charges an ACH batch pays (table input
+-- @ArTransactionIDs: the stand-in hands a table input over as an array of its IDs).
+CREATE OR REPLACE FUNCTION GetACHOpenBalancesForProcessByARTransactionIDs(p_ids integer[] DEFAULT NULL)
+RETURNS TABLE (ARTransactionID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, ChargePostingCodeID integer, CostCenterID integer,
+               PostingDate timestamp, Amount numeric(19,4), DebitGLAcctID integer, CreditGLAcctID integer)
+LANGUAGE sql AS $$
+  SELECT o.ARTransactionID, o.UnitAccountID, o.TAcctID, o.PostingCodeID, o.PostingCodeID, o.CostCenterID, o.PostingDate, o.OpenAmount, o.DebitGLAccountID, o.CreditGLAccountID
+  FROM payments_open_items() o WHERE o.Amount > 0 AND (p_ids IS NULL OR o.ARTransactionID = ANY (p_ids));
+$$;
+
+-- A batch's totals: ta/tc all payments, uta/utc those not yet committed.
+CREATE OR REPLACE FUNCTION payments_ach_batches(p_payment boolean)
+RETURNS TABLE (ACHBatchID integer, ACHBatchName varchar, ACHBatchDate timestamp, ACHReverseFileDate timestamp, ACHFileTime varchar, BankID integer, BankName varchar,
+               ta numeric(19,4), tc integer, uta numeric(19,4), utc integer)
+LANGUAGE sql AS $$
+  SELECT b.ACHBatchID, b.ACHBatchName, b.ACHBatchDate, b.ACHReverseFileDate, b.ACHFileTime, b.BankID, bk.Name,
+         COALESCE(sum(p.Amount), 0), count(p.ACHBatchPaymentID)::integer,
+         COALESCE(sum(p.Amount) FILTER (WHERE NOT p.Committed), 0), (count(p.ACHBatchPaymentID) FILTER (WHERE NOT p.Committed))::integer
+  FROM ACHBatch b LEFT JOIN Banks bk ON bk.BankID = b.BankID
+  LEFT JOIN ACHBatchPayments p ON p.ACHBatchID = b.ACHBatchID AND NOT p.IsDeleted
+  WHERE NOT b.IsDeleted AND NOT b.Committed AND NOT p_payment
+  GROUP BY b.ACHBatchID, bk.Name
+  UNION ALL
+  SELECT b.ACHBatchID, b.ACHBatchName, b.ACHBatchDate, b.ACHReverseFileDate, b.ACHFileTime, b.BankID, bk.Name,
+         COALESCE(sum(i.Amount), 0), count(i.ACHBatchItemID)::integer,
+         COALESCE(sum(i.Amount) FILTER (WHERE NOT i.Committed), 0), (count(i.ACHBatchItemID) FILTER (WHERE NOT i.Committed))::integer
+  FROM PaymentACHBatch b LEFT JOIN Banks bk ON bk.BankID = b.BankID
+  LEFT JOIN PaymentACHBatchItems i ON i.ACHBatchID = b.ACHBatchID AND NOT i.IsDeleted
+  WHERE NOT b.IsDeleted AND NOT b.Committed AND p_payment
+  GROUP BY b.ACHBatchID, bk.Name
+  ORDER BY 3, 1;
+$$;
+
+-- frmACHPendingBatches: homeowner ACH batches generated and not yet posted.
+CREATE OR REPLACE FUNCTION LoadPendingACHBatches()
+RETURNS TABLE (ACHBatchID integer, ACHBatchName varchar, ACHBatchDate timestamp, ACHReverseFileDate timestamp, ACHFileTime varchar, BankID integer, BankName varchar,
+               ta numeric(19,4), tc integer, uta numeric(19,4), utc integer)
+LANGUAGE sql AS $$ SELECT * FROM payments_ach_batches(false) $$;
+
+-- frmACHPendingBatches (outgoing): vendor payment ACH batches not yet committed.
+CREATE OR REPLACE FUNCTION LoadPendingACHPaymentBatches()
+RETURNS TABLE (ACHBatchID integer, ACHBatchName varchar, ACHBatchDate timestamp, ACHReverseFileDate timestamp, ACHFileTime varchar, BankID integer, BankName varchar,
+               ta numeric(19,4), tc integer, uta numeric(19,4), utc integer)
+LANGUAGE sql AS $$ SELECT * FROM payments_ach_batches(true) $$;
+
+-- frmACHPendingBatches / ACHPostingProcess: the payments of a homeowner ACH batch.
+CREATE OR REPLACE FUNCTION LoadACHBatchItems(p_achbatchid integer)
+RETURNS TABLE (ACHBatchPaymentID integer, ACHBatchID integer, ACHBatchDate timestamp, BankName varchar, ClientID integer, ClientName varchar, UnitAccountID integer,
+               AccountNumber varchar, GroupID integer, ARTransactionID integer, AccountingBasis integer, PostingCodeID integer, ChargePostingCodeID integer,
+               TacctID integer, CostCenterID integer, PostingDate timestamp, Amount numeric(19,4), Description varchar, DebitGLAcctID integer, CreditGLAcctID integer,
+               ACHPaymentPlanID integer, ACHDefinitionID integer, Committed boolean, TotalAP numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT p.ACHBatchPaymentID, p.ACHBatchID, b.ACHBatchDate, bk.Name, p.ClientID, c.ClientName, p.UnitAccountID, ua.AccountNumber, ua.GroupID, p.ARTransactionID,
+         p.AccountingBasis, p.PostingCodeID, t.PostingCodeID, p.TAcctID, p.CostCenterID, p.PostingDate, p.Amount, p.Description, pc.DebitGLAcctID, pc.CreditGLAcctID,
+         p.ACHPaymentPlanID, p.ACHDefinitionID, p.Committed,
+         (SELECT COALESCE(sum(a.Amount), 0) FROM AppliedPayments a WHERE a.ARTransChargeID = p.ARTransactionID AND NOT COALESCE(a.IsDeleted, false))
+  FROM ACHBatchPayments p JOIN ACHBatch b ON b.ACHBatchID = p.ACHBatchID LEFT JOIN Banks bk ON bk.BankID = b.BankID
+  LEFT JOIN Clients c ON c.ClientID = p.ClientID LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = p.UnitAccountID
+  LEFT JOIN PostingCodes pc ON pc.PostingCodeID = p.PostingCodeID LEFT JOIN ARTransactions t ON t.ARTransactionID = p.ARTransactionID
+  WHERE p.ACHBatchID = p_achbatchid AND NOT p.IsDeleted
+  ORDER BY c.ClientName, ua.AccountNumber, p.ACHBatchPaymentID;
+$$;
+
+-- frmACHPendingBatches (Clear): the batch and its payments are dropped, none was posted.
+CREATE OR REPLACE FUNCTION ClearACHBatch(p_achbatchid integer, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE ACHBatchPayments SET IsDeleted = true WHERE ACHBatchID = p_achbatchid AND NOT Committed;
+  UPDATE ACHBatch SET IsDeleted = true WHERE ACHBatchID = p_achbatchid;
+$$;
+
+-- 070 ACHPostingProcess: the posted batch is committed.
+CREATE OR REPLACE FUNCTION CommitACHBatch(p_achbatchid integer, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE ACHBatchPayments SET Committed = true WHERE ACHBatchID = p_achbatchid AND NOT IsDeleted;
+  UPDATE ACHBatch SET Committed = true WHERE ACHBatchID = p_achbatchid;
+$$;
+
+-- frmACHPendingBatches (after posting): how many items of the batch were not posted (0 homeowner, 1 vendor batch).
+CREATE OR REPLACE FUNCTION CheckACHBatchPost(p_achbatchid integer, p_batchtype integer)
+RETURNS TABLE (NotPosted integer) LANGUAGE sql AS $$
+  SELECT CASE WHEN p_batchtype = 1
+              THEN (SELECT count(*) FROM PaymentACHBatchItems i WHERE i.ACHBatchID = p_achbatchid AND NOT i.IsDeleted AND NOT i.Committed)
+              ELSE (SELECT count(*) FROM ACHBatchPayments p WHERE p.ACHBatchID = p_achbatchid AND NOT p.IsDeleted AND NOT p.Committed) END::integer;
+$$;
+
+-- 070 ACHFileGeneration: a bank's NACHA header overrides (NonStandardACHSetting(row)).
+CREATE OR REPLACE FUNCTION LoadNonStandardACHSettings(p_bankid integer)
+RETURNS SETOF NonStandardACHSettings LANGUAGE sql AS $$
+  SELECT * FROM NonStandardACHSettings WHERE BankID = p_bankid ORDER BY ID;
+$$;
+
+-- Telmevia frmMain (one-time ACH): the clients on a bank's accounts with homeowners on ACH.
+CREATE OR REPLACE FUNCTION GetOneTimeACHClientsPerBank(p_bankid integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, BankID integer, Active text, ACHCount integer)
+LANGUAGE sql AS $$
+  SELECT c.ClientID, c.ClientName, p_bankid, b.ACHClientsActive,
+         (SELECT count(*) FROM ACHDefinitions d JOIN UnitAccounts ua ON ua.UnitAccountID = d.UnitAccountID
+          WHERE ua.ClientID = c.ClientID AND COALESCE(d.IsActive, true) AND NOT COALESCE(d.IsDeleted, false))::integer
+  FROM Clients c LEFT JOIN Banks b ON b.BankID = p_bankid
+  WHERE EXISTS (SELECT 1 FROM Accounts a WHERE a.ClientID = c.ClientID AND a.BankID = p_bankid) AND NOT c.IsDeleted
+  ORDER BY c.ClientName;
+$$;
+
+-- Positive pay: the checks of a bank's accounts written (or voided) since a date and not yet sent.
+CREATE OR REPLACE FUNCTION LoadPaymentsForPositivePayOutput(p_bankid integer, p_startdate timestamp)
+RETURNS TABLE (PaymentID integer, PaymentType integer, PaymentGLAccountID integer, CheckNumber varchar, Amount numeric(19,4), PaymentDate timestamp, CheckDate timestamp,
+               PayeeName varchar, Voided boolean, BankAccountNumber varchar, BranchIdentifier varchar)
+LANGUAGE sql AS $$
+  SELECT p.PaymentID, p.PaymentType, p.PaymentGLAccountID, p.CheckNumber, p.Amount, p.PaymentDate, p.PaymentDate, p.PayeeName, COALESCE(p.Voided, false),
+         a.BankAccountNumber, b.BranchIdentifier
+  FROM Payments p JOIN Accounts a ON a.AccountID = p.PaymentGLAccountID LEFT JOIN Banks b ON b.BankID = a.BankID
+  WHERE a.BankID = p_bankid AND p.PaymentDate >= p_startdate AND NOT COALESCE(p.IsDeleted, false)
+    AND NOT EXISTS (SELECT 1 FROM PosPayItems i JOIN PosPayFiles f ON f.PosPayFileID = i.PosPayFileID AND NOT f.IsDeleted WHERE i.PaymentID = p.PaymentID)
+  ORDER BY p.PaymentDate, p.CheckNumber;
+$$;
+
+-- Positive pay: a new file of a bank; output NewID.
+CREATE OR REPLACE FUNCTION CreatePosPayFile(p_bankid integer, p_rundate timestamp, p_startdate timestamp, p_userid integer)
+RETURNS TABLE (NewID integer) LANGUAGE sql AS $$
+  INSERT INTO PosPayFiles (BankID, RunDate, StartDate, CreatedBy) VALUES (p_bankid, p_rundate, p_startdate, p_userid) RETURNING PosPayFileID;
+$$;
+
+-- Positive pay: a payment written to a file.
+CREATE OR REPLACE FUNCTION SavePosPayItem(p_paymentid integer, p_pospayfileid integer)
+RETURNS void LANGUAGE sql AS $$
+  INSERT INTO PosPayItems (PosPayFileID, PaymentID) VALUES (p_pospayfileid, p_paymentid);
+$$;
+
+-- Positive pay / frmPosPayBatches: a file rolled back, its payments free for the next file.
+CREATE OR REPLACE FUNCTION ClearPositivePayFile(p_pospayfileid integer, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  DELETE FROM PosPayItems WHERE PosPayFileID = p_pospayfileid;
+  UPDATE PosPayFiles SET IsDeleted = true WHERE PosPayFileID = p_pospayfileid;
+$$;
+
+CREATE OR REPLACE FUNCTION GetPositivePayFileConfigByOutputType(p_outputtype integer)
+RETURNS SETOF PositivePayFileConfigs LANGUAGE sql AS $$
+  SELECT * FROM PositivePayFileConfigs WHERE OutputType = p_outputtype;
+$$;
+
+CREATE OR REPLACE FUNCTION GetPositivePayFileColumnsByOutputType(p_outputtype integer)
+RETURNS TABLE (ColumnID integer, "position" integer, ColumnName varchar, DisplayName varchar, ValueMaxLength integer, PadCharacter varchar, PadLeftRight integer,
+               FormatString varchar, ReplacementValueCount integer)
+LANGUAGE sql AS $$
+  SELECT c.ColumnID, c.Position, c.ColumnName, c.DisplayName, c.ValueMaxLength, c.PadCharacter, c.PadLeftRight, c.FormatString,
+         (SELECT count(*) FROM PositivePayFileColumnValueReplacements r WHERE r.ColumnID = c.ColumnID)::integer
+  FROM PositivePayFileColumns c WHERE c.OutputType = p_outputtype ORDER BY c.Position;
+$$;
+
+CREATE OR REPLACE FUNCTION GetPositivePayFileConfigColumnValueReplacements(p_columnid integer)
+RETURNS TABLE (TextToFind varchar, TextToReplace varchar) LANGUAGE sql AS $$
+  SELECT r.TextToFind, r.TextToReplace FROM PositivePayFileColumnValueReplacements r WHERE r.ColumnID = p_columnid ORDER BY r.ReplacementID;
+$$;
+
+-- Scheduled positive pay (QUAVENO): checks written or voided since the last run that the bank has not been sent.
+CREATE OR REPLACE FUNCTION SCHED_QUAVENOPositivePay(p_lastrundate timestamp)
+RETURNS TABLE (PaymentID integer, PaymentType integer, PaymentGLAccountID integer, CheckNumber varchar, Amount numeric(19,4), PaymentDate timestamp, Voided boolean, PayeeName varchar)
+LANGUAGE sql AS $$
+  SELECT p.PaymentID, p.PaymentType, p.PaymentGLAccountID, p.CheckNumber, p.Amount, p.PaymentDate, COALESCE(p.Voided, false), p.PayeeName
+  FROM Payments p
+  WHERE NOT COALESCE(p.IsDeleted, false) AND p.DateCreated >= COALESCE(p_lastrundate, '-infinity')
+    AND ((NOT COALESCE(p.Voided, false) AND NOT COALESCE(p.PosPaySent, false)) OR (COALESCE(p.Voided, false) AND NOT COALESCE(p.PosPayVoidSent, false)))
+  ORDER BY p.PaymentID;
+$$;
+
+-- The payment was sent to the bank's positive pay (as issued, or as void).
+CREATE OR REPLACE FUNCTION SetQUAVENOPosPay(p_paymentid integer, p_voided boolean DEFAULT false)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE Payments SET PosPaySent = true, PosPayVoidSent = PosPayVoidSent OR COALESCE(p_voided, false) WHERE PaymentID = p_paymentid;
+$$;
+CREATE OR REPLACE FUNCTION SetQUAVENOPosPay(p_paymentid integer, p_voided integer)
+RETURNS void LANGUAGE sql AS $$ SELECT SetQUAVENOPosPay(p_paymentid, p_voided <> 0) $$;
+
+-- ===================================================================== delinquency
+
+-- Owner name, address and sort keys of a homeowner account, as the delinquency lists show them.
+CREATE OR REPLACE FUNCTION payments_delinquency_rows()
+RETURNS TABLE (DelinquencyID integer, ClientID integer, ClientName varchar, GroupID integer, UnitID integer, UnitAccountID integer, AccountNumber varchar,
+               Owner varchar, Address varchar, ProcessID integer, ProcessName varchar, StageID integer, StageName varchar, StageCode varchar, TAcctID integer,
+               DelinquencyDate timestamp, AsOfDate timestamp, NextActionDate timestamp, Closed integer, DateClosed timestamp, VendorID integer,
+               ManualProcessOnly boolean, ManualReasonID integer, ManualProcessReason varchar, IsDeleted boolean, IsCurrent boolean, CurrentBal numeric(19,4),
+               LastPaymentDate timestamp, LastPaymentAmount numeric(19,4), LotNumberSort integer, UnitNumberSort varchar, AddressSort varchar, DivisionID integer)
+LANGUAGE sql AS $$
+  SELECT d.DelinquencyID, d.ClientID, c.ClientName, d.GroupID, COALESCE(d.UnitID, ua.UnitID), d.UnitAccountID, ua.AccountNumber,
+         payments_owner_name(d.UnitAccountID), u.Address1, d.ProcessID, p.ProcessName, d.StageID, s.StageName, s.StageCode, d.TAcctID,
+         d.DelinquencyDate, d.AsOfDate, d.NextActionDate, COALESCE(d.Closed, 0), d.DateClosed, d.VendorID,
+         COALESCE(d.ManualProcessOnly, false), d.ManualReasonID, r.ReasonText, COALESCE(d.IsDeleted, false), COALESCE(ua.IsCurrent, true),
+         COALESCE((SELECT sum(t.Amount) FROM ARTransactions t WHERE t.UnitAccountID = d.UnitAccountID AND NOT COALESCE(t.IsDeleted, false)
+                     AND (d.TAcctID IS NULL OR d.TAcctID = 0 OR t.TAcctID = d.TAcctID)), 0),
+         lp.PostingDate, -lp.Amount, u.LotNumber, u.UnitNumber, u.Address1, c.DivisionID
+  FROM Delinquencies d JOIN Clients c ON c.ClientID = d.ClientID
+  LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = d.UnitAccountID LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  LEFT JOIN DelinquencyProcesses p ON p.ProcessID = d.ProcessID LEFT JOIN DelinquencyStages s ON s.StageID = d.StageID
+  LEFT JOIN ManualProcessReasons r ON r.ID = d.ManualReasonID
+  LEFT JOIN LATERAL (SELECT t.PostingDate, t.Amount FROM ARTransactions t WHERE t.UnitAccountID = d.UnitAccountID AND t.Amount < 0
+                     AND NOT COALESCE(t.IsDeleted, false) AND NOT COALESCE(t.Reversed, false) ORDER BY t.PostingDate DESC, t.ARTransactionID DESC LIMIT 1) lp ON true;
+$$;
+
+-- frmDelinquency / frmDelinquencyViewer: one delinquency (Delinquency.Delinquency(row)).
+CREATE OR REPLACE FUNCTION LoadDelinquency(p_delinquencyid integer, p_clientid integer)
+RETURNS TABLE (DelinquencyID integer, ClientID integer, GroupID integer, UnitID integer, UnitAccountID integer, ProcessID integer, ProcessName varchar,
+               StageID integer, TAcctID integer, DelinquencyDate timestamp, AsOfDate timestamp, NextActionDate timestamp, Closed integer, VendorID integer,
+               ManualProcessOnly boolean, ManualReasonID integer, ManualProcessReason varchar, IsDeleted boolean)
+LANGUAGE sql AS $$
+  SELECT r.DelinquencyID, r.ClientID, r.GroupID, r.UnitID, r.UnitAccountID, r.ProcessID, r.ProcessName, r.StageID, r.TAcctID, r.DelinquencyDate, r.AsOfDate,
+         r.NextActionDate, r.Closed, r.VendorID, r.ManualProcessOnly, r.ManualReasonID, r.ManualProcessReason, r.IsDeleted
+  FROM payments_delinquency_rows() r WHERE r.DelinquencyID = p_delinquencyid;
+$$;
+
+-- Delinquency.Save: inserts (DelinquencyID 0) or updates a delinquency; output NewID.
+CREATE OR REPLACE FUNCTION SaveDelinquency(p_delinquencyid integer, p_clientid integer, p_groupid integer, p_unitid integer, p_unitaccountid integer,
+  p_artransactionid integer, p_processid integer, p_delinquencydate timestamp, p_description text, p_feeamount numeric, p_manualprocessonly boolean,
+  p_manualprocessreason integer, p_vendorid integer, p_closed integer, p_asofdate timestamp, p_batchid integer, p_isdeleted integer, p_userid integer)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE id integer := p_delinquencyid;
+BEGIN
+  IF COALESCE(id, 0) = 0 THEN
+    INSERT INTO Delinquencies (ClientID, GroupID, UnitID, UnitAccountID, ProcessID, StageID, TAcctID, DelinquencyDate, Description, FeeAmount, ManualProcessOnly,
+                               ManualReasonID, VendorID, Closed, AsOfDate, BatchID, IsDeleted, CreatedBy)
+    VALUES (p_clientid, p_groupid, p_unitid, p_unitaccountid, p_processid,
+            (SELECT s.StageID FROM DelinquencyStages s WHERE s.ProcessID = p_processid AND NOT COALESCE(s.IsDeleted, false) ORDER BY s.DisplayOrder, s.StageID LIMIT 1),
+            (SELECT t.TAcctID FROM ARTransactions t WHERE t.ARTransactionID = p_artransactionid),
+            p_delinquencydate, p_description, p_feeamount, COALESCE(p_manualprocessonly, false), NULLIF(p_manualprocessreason, 0), NULLIF(p_vendorid, 0),
+            COALESCE(p_closed, 0), p_asofdate, NULLIF(p_batchid, 0), COALESCE(p_isdeleted, 0) <> 0, p_userid)
+    RETURNING DelinquencyID INTO id;
+    UPDATE ARTransactions SET DelinquencyID = id WHERE ARTransactionID = p_artransactionid AND COALESCE(p_artransactionid, 0) <> 0;
+  ELSE
+    UPDATE Delinquencies SET ClientID = p_clientid, GroupID = p_groupid, UnitID = p_unitid, UnitAccountID = p_unitaccountid, ProcessID = p_processid,
+           DelinquencyDate = p_delinquencydate, Description = p_description, FeeAmount = p_feeamount, ManualProcessOnly = COALESCE(p_manualprocessonly, false),
+           ManualReasonID = NULLIF(p_manualprocessreason, 0), VendorID = NULLIF(p_vendorid, 0), Closed = COALESCE(p_closed, 0),
+           DateClosed = CASE WHEN COALESCE(p_closed, 0) <> 0 THEN COALESCE(DateClosed, LOCALTIMESTAMP) END,
+           AsOfDate = p_asofdate, IsDeleted = COALESCE(p_isdeleted, 0) <> 0, LastModified = LOCALTIMESTAMP, ModifiedBy = p_userid
+    WHERE DelinquencyID = id;
+  END IF;
+  RETURN QUERY SELECT id;
+END $$;
+
+-- frmDelinquencyViewer: the delinquencies the viewer's filters select (a homeowner account, a
+-- group, a client or a division; open and/or closed; a process, stages, a vendor, dates).
+CREATE OR REPLACE FUNCTION LoadDelinquencies(p_unitaccountid integer, p_groupid integer, p_clientid integer, p_divisionid integer, p_statusopen boolean,
+  p_statusclosed boolean, p_processid integer, p_stageids varchar, p_vendorid integer, p_usedates boolean, p_datestart timestamp, p_dateend timestamp,
+  p_userid integer, p_showinactiveclients boolean)
+RETURNS TABLE (DelinquencyID integer, ClientID integer, "Client" varchar, GroupID integer, UnitID integer, UnitAccountID integer, "Account Number" varchar,
+               "Owner" varchar, "Address" varchar, ProcessID integer, "Process" varchar, StageID integer, "Stage" varchar, tacctid integer,
+               "Delinquency Date" timestamp, "Next Action Date" timestamp, "Closed" boolean, VendorID integer, ManualReasonID integer, IsDeleted boolean,
+               "Current Balance" numeric(19,4), "Last Payment Date" timestamp, "Last Payment Amount" numeric(19,4),
+               LotNumberSort integer, UnitNumberSort varchar, AddressSort varchar)
+LANGUAGE sql AS $$
+  SELECT r.DelinquencyID, r.ClientID, r.ClientName, r.GroupID, r.UnitID, r.UnitAccountID, r.AccountNumber, r.Owner, r.Address, r.ProcessID, r.ProcessName,
+         r.StageID, r.StageName, r.TAcctID, r.DelinquencyDate, r.NextActionDate, r.Closed <> 0, r.VendorID, r.ManualReasonID, r.IsDeleted,
+         r.CurrentBal, r.LastPaymentDate, r.LastPaymentAmount, r.LotNumberSort, r.UnitNumberSort, r.AddressSort
+  FROM payments_delinquency_rows() r
+  WHERE NOT r.IsDeleted
+    AND (COALESCE(p_unitaccountid, 0) = 0 OR r.UnitAccountID = p_unitaccountid)
+    AND (COALESCE(p_groupid, 0) = 0 OR r.GroupID = p_groupid)
+    AND (COALESCE(p_clientid, 0) = 0 OR r.ClientID = p_clientid)
+    AND (COALESCE(p_divisionid, 0) = 0 OR r.DivisionID = p_divisionid)
+    AND ((COALESCE(p_statusopen, false) AND r.Closed = 0) OR (COALESCE(p_statusclosed, false) AND r.Closed <> 0))
+    AND (COALESCE(p_processid, 0) = 0 OR r.ProcessID = p_processid)
+    AND (COALESCE(p_stageids, '') = '' OR r.StageID::text = ANY (string_to_array(replace(p_stageids, ' ', ''), ',')))
+    AND (COALESCE(p_vendorid, 0) = 0 OR r.VendorID = p_vendorid)
+    AND (NOT COALESCE(p_usedates, false) OR r.DelinquencyDate BETWEEN p_datestart AND p_dateend)
+  ORDER BY r.ClientName, r.AccountNumber, r.DelinquencyDate;
+$$;
+
+-- frmDelinquencyViewer: one row again after a change (same columns as LoadDelinquencies).
+CREATE OR REPLACE FUNCTION ReLoadDelinquency(p_delinquencyid integer)
+RETURNS TABLE (DelinquencyID integer, ClientID integer, "Client" varchar, GroupID integer, UnitID integer, UnitAccountID integer, "Account Number" varchar,
+               "Owner" varchar, "Address" varchar, ProcessID integer, "Process" varchar, StageID integer, "Stage" varchar, tacctid integer,
+               "Delinquency Date" timestamp, "Next Action Date" timestamp, "Closed" boolean, VendorID integer, ManualReasonID integer, IsDeleted boolean,
+               "Current Balance" numeric(19,4), "Last Payment Date" timestamp, "Last Payment Amount" numeric(19,4),
+               LotNumberSort integer, UnitNumberSort varchar, AddressSort varchar)
+LANGUAGE sql AS $$
+  SELECT * FROM LoadDelinquencies(NULL, NULL, (SELECT d.ClientID FROM Delinquencies d WHERE d.DelinquencyID = p_delinquencyid), NULL, true, true,
+                                  NULL, NULL, NULL, false, NULL, NULL, NULL, true) l
+  WHERE l.DelinquencyID = p_delinquencyid;
+$$;
+
+-- frmDelinquencyViewer: a homeowner account's summary row of a process (its latest delinquency).
+CREATE OR REPLACE FUNCTION ReLoadDelinquencySummary(p_unitaccountid integer, p_processid integer)
+RETURNS TABLE (DelinquencyID integer, ClientID integer, "Client" varchar, GroupID integer, UnitID integer, UnitAccountID integer, "Account Number" varchar,
+               "Owner" varchar, "Address" varchar, ProcessID integer, "Process" varchar, StageID integer, "Stage" varchar, tacctid integer,
+               "Delinquency Date" timestamp, "Next Action Date" timestamp, "Closed" boolean, VendorID integer, ManualReasonID integer, IsDeleted boolean,
+               "Current Balance" numeric(19,4), "Last Payment Date" timestamp, "Last Payment Amount" numeric(19,4),
+               LotNumberSort integer, UnitNumberSort varchar, AddressSort varchar)
+LANGUAGE sql AS $$
+  SELECT * FROM LoadDelinquencies(p_unitaccountid, NULL, NULL, NULL, true, true, p_processid, NULL, NULL, false, NULL, NULL, NULL, true) l
+  ORDER BY l."Delinquency Date" DESC, l.DelinquencyID DESC LIMIT 1;
+$$;
+
+-- frmDelinquencyList: the delinquencies of a homeowner account to pick from.
+CREATE OR REPLACE FUNCTION LoadDelinquenciesUnitAccount(p_unitid integer, p_unitaccountid integer)
+RETURNS TABLE (DelinquencyID integer, ProcessName varchar, StageName varchar, DelinquencyDate timestamp, Closed integer, UnitAccountID integer, ClientID integer)
+LANGUAGE sql AS $$
+  SELECT r.DelinquencyID, r.ProcessName, r.StageName, r.DelinquencyDate, r.Closed, r.UnitAccountID, r.ClientID FROM payments_delinquency_rows() r
+  WHERE r.UnitAccountID = p_unitaccountid AND NOT r.IsDeleted ORDER BY r.DelinquencyDate DESC;
+$$;
+
+-- Delinquency.Actions: the actions taken on a delinquency (DelinquencyAction(row)).
+CREATE OR REPLACE FUNCTION LoadDelinquencyActions(p_delinquencyid integer)
+RETURNS SETOF DelinquencyActions LANGUAGE sql AS $$
+  SELECT * FROM DelinquencyActions WHERE DelinquencyID = p_delinquencyid AND NOT COALESCE(IsDeleted, false) ORDER BY ActionDate, DelinquencyActionID;
+$$;
+
+-- Delinquency.Charges / frmDelinquency: the charges of a delinquency with what is still owed.
+CREATE OR REPLACE FUNCTION GetDelinquencyItemCharges(p_delinquencyid integer)
+RETURNS TABLE (ARTransactionID integer, PostingDate timestamp, PostingCode varchar, Description varchar, Amount numeric(19,4), Balance numeric(19,4),
+               Selected boolean, CostCenterID integer, TAcctID integer)
+LANGUAGE sql AS $$
+  SELECT o.ARTransactionID, o.PostingDate, pc.PostingCode, o.Description, o.Amount, o.OpenAmount, true, o.CostCenterID, o.TAcctID
+  FROM payments_open_items() o LEFT JOIN PostingCodes pc ON pc.PostingCodeID = o.PostingCodeID
+  JOIN ARTransactions t ON t.ARTransactionID = o.ARTransactionID
+  WHERE t.DelinquencyID = p_delinquencyid ORDER BY o.PostingDate, o.ARTransactionID;
+$$;
+
+-- ExistingDelinquencyUnitItem: the AR transactions of an existing delinquency.
+CREATE OR REPLACE FUNCTION LoadARTransactionsForExistingDelinquency(p_delinquencyid integer)
+RETURNS TABLE (ARTransactionID integer, PostingDate timestamp, PostingCodeID integer, Description varchar, Amount numeric(19,4), CostCenterID integer, TAcctID integer)
+LANGUAGE sql AS $$
+  SELECT t.ARTransactionID, t.PostingDate, t.PostingCodeID, t.Description, t.Amount, t.CCID, t.TAcctID FROM ARTransactions t
+  WHERE t.DelinquencyID = p_delinquencyid AND NOT COALESCE(t.IsDeleted, false) ORDER BY t.PostingDate, t.ARTransactionID;
+$$;
+
+-- Delinquency summaries (FrmGroupedDelinquency): charges of the delinquencies a where-clause on
+-- d (Delinquencies) and t (ARTransactions) names, built by the form from delinquency IDs.
+CREATE OR REPLACE FUNCTION LoadDelinquencySummaryChargesMultiple(p_where text)
+RETURNS TABLE ("Posting Date" timestamp, "Posting Code" varchar, "Description" varchar, "Amount" numeric(19,4), "Balance" numeric(19,4), ARTransactionID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  RETURN QUERY EXECUTE 'SELECT t.PostingDate, pc.PostingCode, t.Description, t.Amount, o.OpenAmount, t.ARTransactionID
+     FROM ARTransactions t JOIN Delinquencies d ON d.DelinquencyID = t.DelinquencyID JOIN payments_open_items() o ON o.ARTransactionID = t.ARTransactionID
+     LEFT JOIN PostingCodes pc ON pc.PostingCodeID = t.PostingCodeID WHERE ' || COALESCE(NULLIF(p_where, ''), 'true') || ' ORDER BY t.PostingDate, t.ARTransactionID';
+END $$;
+
+CREATE OR REPLACE FUNCTION LoadDelinquencySummaryNotes(p_where text)
+RETURNS TABLE (NoteID integer, "Note" text, "Date" timestamp, DelinquencyID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  RETURN QUERY EXECUTE 'SELECT a.DelinquencyActionID, a.Action::text, a.ActionDate, d.DelinquencyID FROM DelinquencyActions a
+     JOIN Delinquencies d ON d.DelinquencyID = a.DelinquencyID WHERE NOT COALESCE(a.IsDeleted, false) AND (' || COALESCE(NULLIF(p_where, ''), 'true') || ') ORDER BY a.ActionDate';
+END $$;
+
+CREATE OR REPLACE FUNCTION LoadDelinquencySummaryDocuments(p_delinquencies text)
+RETURNS TABLE (PDocID integer, "Document" varchar, "Date" timestamp, DelinquencyID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  RETURN QUERY EXECUTE 'SELECT a.DelinquencyActionID, COALESCE(a.Action, '''')::varchar, a.ActionDate, d.DelinquencyID FROM DelinquencyActions a
+     JOIN Delinquencies d ON d.DelinquencyID = a.DelinquencyID WHERE a.TemplateID IS NOT NULL AND NOT COALESCE(a.IsDeleted, false) AND d.DelinquencyID IN '
+     || COALESCE(NULLIF(p_delinquencies, ''), '(NULL)') || ' ORDER BY a.ActionDate';
+END $$;
+
+-- Delinquency processes and stages.
+CREATE OR REPLACE FUNCTION LoadAllClientDelinquencyProcessess()
+RETURNS SETOF DelinquencyProcesses LANGUAGE sql AS $$
+  SELECT * FROM DelinquencyProcesses WHERE NOT IsDeleted ORDER BY ProcessOrder, ProcessName;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadClientDelinquencyProcessess(p_clientid integer)
+RETURNS TABLE (ProcessID integer, ProcessName varchar, ProcessType integer, ProcessOrder integer, SingleStepProcess boolean, CombineFees boolean,
+               GroupTransactions boolean, DaysToStartProcess integer, MinimumBalance numeric(19,4), MaximumBalance numeric(19,4), ClientID integer, Excluded boolean)
+LANGUAGE sql AS $$
+  SELECT p.ProcessID, p.ProcessName, p.ProcessType, p.ProcessOrder, p.SingleStepProcess, p.CombineFees, p.GroupTransactions, p.DaysToStartProcess,
+         p.MinimumBalance, p.MaximumBalance, p_clientid, false
+  FROM DelinquencyProcesses p
+  WHERE NOT p.IsDeleted AND EXISTS (SELECT 1 FROM LinkClientPCtoDelinquencyProcess l WHERE l.DelinquencyProcessID = p.ProcessID AND l.ClientID = p_clientid)
+  ORDER BY p.ProcessOrder, p.ProcessName;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadAllDelinquencyStages()
+RETURNS SETOF DelinquencyStages LANGUAGE sql AS $$
+  SELECT * FROM DelinquencyStages WHERE NOT COALESCE(IsDeleted, false) ORDER BY ProcessID, DisplayOrder, StageID;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadDelinquencyStage(p_stageid integer)
+RETURNS SETOF DelinquencyStages LANGUAGE sql AS $$
+  SELECT * FROM DelinquencyStages WHERE StageID = p_stageid;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadAllClientDelinquencyOverrides()
+RETURNS SETOF DelinquencyOverrides LANGUAGE sql AS $$
+  SELECT * FROM DelinquencyOverrides WHERE NOT COALESCE(IsDeleted, false) ORDER BY ClientID, ProcessID, StageID;
+$$;
+
+-- frmConfigDelinquencyStageOrder: a stage's place in its process.
+CREATE OR REPLACE FUNCTION UpdateStageDisplayOrder(p_stageid integer, p_displayorder integer, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE DelinquencyStages SET DisplayOrder = p_displayorder, LastModified = LOCALTIMESTAMP, ModifiedBy = p_userid WHERE StageID = p_stageid;
+$$;
+
+-- frmManualDelinquencyOptions: whether a stage is handled by hand for a client (its override first).
+CREATE OR REPLACE FUNCTION LoadDelinquencyStageManualStatus(p_stageid integer, p_clientid integer)
+RETURNS TABLE (ManualStage integer) LANGUAGE sql AS $$
+  SELECT CASE WHEN COALESCE((SELECT o.ManualStage FROM DelinquencyOverrides o WHERE o.StageID = p_stageid AND o.ClientID = p_clientid AND NOT COALESCE(o.IsDeleted, false) LIMIT 1),
+                            (SELECT s.ManualStage FROM DelinquencyStages s WHERE s.StageID = p_stageid), false) THEN 1 ELSE 0 END;
+$$;
+
+-- frmConfigDelinquencyStageOverride: a client's fee overrides of a stage.
+CREATE OR REPLACE FUNCTION LoadDelinquencyStageFeeOverrides(p_stageid integer, p_clientid integer)
+RETURNS TABLE (OverrideID integer, ClientID integer, FeeID integer, FeeTypeID integer, FeeTypeName varchar, ProcessID integer, StageID integer, Description varchar,
+               Amount numeric(19,4), OriginalAmount numeric(19,4), Percentage numeric(19,4), PercentageAmount numeric(19,4), Included boolean)
+LANGUAGE sql AS $$
+  SELECT o.OverrideID, o.ClientID, o.FeeID, o.FeeTypeID, ft.FeeTypeName, o.ProcessID, o.StageID, o.Description, o.Amount, o.Amount, o.Percentage, o.Amount, o.Included
+  FROM DelinquencyStageFeeOverrides o LEFT JOIN DelinquencyFeeTypes ft ON ft.FeeTypeID = o.FeeTypeID
+  WHERE o.StageID = p_stageid AND o.ClientID = p_clientid AND NOT o.IsDeleted ORDER BY o.OverrideID;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadAllDelinquencyStageFeeOverrides()
+RETURNS TABLE (OverrideID integer, ClientID integer, FeeID integer, FeeTypeID integer, FeeTypeName varchar, ProcessID integer, StageID integer, Description varchar,
+               Amount numeric(19,4), OriginalAmount numeric(19,4), Percentage numeric(19,4), PercentageAmount numeric(19,4), Included boolean)
+LANGUAGE sql AS $$
+  SELECT o.OverrideID, o.ClientID, o.FeeID, o.FeeTypeID, ft.FeeTypeName, o.ProcessID, o.StageID, o.Description, o.Amount, o.Amount, o.Percentage, o.Amount, o.Included
+  FROM DelinquencyStageFeeOverrides o LEFT JOIN DelinquencyFeeTypes ft ON ft.FeeTypeID = o.FeeTypeID
+  WHERE NOT o.IsDeleted ORDER BY o.ClientID, o.StageID, o.OverrideID;
+$$;
+
+-- Fee types, all and as a client posts them.
+CREATE OR REPLACE FUNCTION LoadDelinquencyFeeTypes()
+RETURNS TABLE (FeeTypeID integer, FeeTypeName varchar) LANGUAGE sql AS $$
+  SELECT f.FeeTypeID, f.FeeTypeName FROM DelinquencyFeeTypes f WHERE NOT f.IsDeleted ORDER BY f.FeeTypeName;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadDelinquencyClientFeeTypeSettings(p_clientid integer)
+RETURNS TABLE (FeeTypeID integer, FeeTypeName varchar, PostingCodeID integer, PostingCode varchar, ClientID integer)
+LANGUAGE sql AS $$
+  SELECT f.FeeTypeID, f.FeeTypeName, l.PostingCodeID, pc.PostingCode, l.ClientID
+  FROM DelinquencyFeeTypes f JOIN LinkClientPCtoDelinquencyFeeType l ON l.FeeTypeID = f.FeeTypeID AND l.ClientID = p_clientid
+  LEFT JOIN PostingCodes pc ON pc.PostingCodeID = l.PostingCodeID
+  WHERE NOT f.IsDeleted ORDER BY f.FeeTypeName;
+$$;
+
+-- frmConfigDelinquency: a client's processes with their charge posting codes.
+CREATE OR REPLACE FUNCTION LoadDelinquencyClientSettings(p_clientid integer)
+RETURNS TABLE (DelinquencyProcessID integer, ProcessName varchar, ClientID integer, PostingCodeID integer, PostingCode varchar)
+LANGUAGE sql AS $$
+  SELECT l.DelinquencyProcessID, p.ProcessName, l.ClientID, l.PostingCodeID, pc.PostingCode
+  FROM LinkClientPCtoDelinquencyProcess l LEFT JOIN DelinquencyProcesses p ON p.ProcessID = l.DelinquencyProcessID
+  LEFT JOIN PostingCodes pc ON pc.PostingCodeID = l.PostingCodeID
+  WHERE l.ClientID = p_clientid ORDER BY p.ProcessName, pc.PostingCode;
+$$;
+
+-- DelinquencyProcessing: every client's process links (the caller also reads a second set, the
+-- fee-type links, which the stand-in's one result set cannot carry; see LoadDelinquencyClientFeeTypeSettings).
+CREATE OR REPLACE FUNCTION LoadClientDelinquencySettings()
+RETURNS TABLE (DelinquencyProcessID integer, ClientID integer, PostingCodeID integer)
+LANGUAGE sql AS $$
+  SELECT l.DelinquencyProcessID, l.ClientID, l.PostingCodeID FROM LinkClientPCtoDelinquencyProcess l ORDER BY l.ClientID, l.DelinquencyProcessID;
+$$;
+
+-- frmDelinquencyClientSelect: the clients the user may run delinquency for, with how many
+-- processes and fee types each has configured.
+CREATE OR REPLACE FUNCTION LoadDelinquencyClients(p_userid integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, DPCount integer, DFTCount integer)
+LANGUAGE sql AS $$
+  SELECT c.ClientID, c.ClientName,
+         (SELECT count(DISTINCT l.DelinquencyProcessID) FROM LinkClientPCtoDelinquencyProcess l WHERE l.ClientID = c.ClientID)::integer,
+         (SELECT count(DISTINCT l.FeeTypeID) FROM LinkClientPCtoDelinquencyFeeType l WHERE l.ClientID = c.ClientID)::integer
+  FROM Clients c WHERE NOT c.IsDeleted AND NOT c.InActive ORDER BY c.ClientName;
+$$;
+
+-- frmDelinquencyFilter: vendors (collection firms) named on delinquencies.
+CREATE OR REPLACE FUNCTION LoadDelinquencyVendors()
+RETURNS TABLE (VendorID integer, VendorName varchar) LANGUAGE sql AS $$
+  SELECT v.VendorID, v.VendorName FROM Vendors v WHERE v.VendorID IN (SELECT d.VendorID FROM Delinquencies d WHERE d.VendorID IS NOT NULL) ORDER BY v.VendorName;
+$$;
+
+-- frmDelinquencyClientSelect: delinquency runs saved before (DelinquencyPosts).
+CREATE OR REPLACE FUNCTION LoadDelinquencyPastPostings()
+RETURNS TABLE (PostID integer, DateCreated timestamp, UsersName varchar) LANGUAGE sql AS $$
+  SELECT p.PostID, p.DateCreated, (COALESCE(e.FirstName || ' ', '') || COALESCE(e.LastName, ''))::varchar
+  FROM DelinquencyPosts p LEFT JOIN Employees e ON e.EmployeeID = p.CreatedBy ORDER BY p.DateCreated DESC;
+$$;
+
+-- Delinquency process runs: the open delinquencies of a client with account details.
+CREATE OR REPLACE FUNCTION LoadDelinquencyOpenProcessesByClient(p_clientid integer)
+RETURNS TABLE (DelinquencyID integer, ClientID integer, GroupID integer, UnitID integer, UnitAccountID integer, AccountNumber varchar, ProcessID integer, StageID integer,
+               TAcctID integer, DelinquencyDate timestamp, NextActionDate timestamp, ManualProcessOnly boolean, IsCurrent boolean, Address varchar, LastName varchar,
+               LotNumber varchar, DelinquentAmount numeric(19,4), VendorID integer)
+LANGUAGE sql AS $$
+  SELECT r.DelinquencyID, r.ClientID, r.GroupID, r.UnitID, r.UnitAccountID, r.AccountNumber, r.ProcessID, r.StageID, r.TAcctID, r.DelinquencyDate, r.NextActionDate,
+         r.ManualProcessOnly, r.IsCurrent, r.Address,
+         (SELECT ct.LastName FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID WHERE l.UnitAccountID = r.UnitAccountID ORDER BY ct.ContactID LIMIT 1),
+         r.LotNumberSort::varchar, r.CurrentBal, r.VendorID
+  FROM payments_delinquency_rows() r WHERE r.ClientID = p_clientid AND r.Closed = 0 AND NOT r.IsDeleted ORDER BY r.AccountNumber, r.ProcessID;
+$$;
+
+-- 070 ARAutomation: open delinquencies of a client with what is still owed on them and whether
+-- their stage closes itself.
+CREATE OR REPLACE FUNCTION LoadDelinquencyProcessesToCloseByClient(p_clientid integer)
+RETURNS TABLE (DelinquencyID integer, UnitAccountID integer, ProcessID integer, StageID integer, DelinquentAmount numeric(19,4), AutoClose boolean)
+LANGUAGE sql AS $$
+  SELECT r.DelinquencyID, r.UnitAccountID, r.ProcessID, r.StageID, GREATEST(r.CurrentBal, 0), COALESCE(s.AutoClose, false)
+  FROM payments_delinquency_rows() r LEFT JOIN DelinquencyStages s ON s.StageID = r.StageID
+  WHERE r.ClientID = p_clientid AND r.Closed = 0 AND NOT r.IsDeleted;
+$$;
+
+-- 070 ARAutomation: each homeowner account's delinquency stage code and accounting hold.
+CREATE OR REPLACE FUNCTION GetAllClientDelinquencyStatuses()
+RETURNS TABLE (UnitAccountID integer, ClientID integer, StageCode varchar, AccountingHold boolean)
+LANGUAGE sql AS $$
+  SELECT DISTINCT ON (r.UnitAccountID) r.UnitAccountID, r.ClientID, r.StageCode, COALESCE(s.StatementHold, false)
+  FROM payments_delinquency_rows() r LEFT JOIN DelinquencyStages s ON s.StageID = r.StageID
+  WHERE r.Closed = 0 AND NOT r.IsDeleted ORDER BY r.UnitAccountID, s.DisplayOrder DESC;
+$$;
+
+-- DelinquencyProcessing (super advance): the furthest stage reached by the open delinquencies of an account on a transaction account.
+CREATE OR REPLACE FUNCTION GetCurrentMostAdvancedDelStageID(p_unitaccountid integer, p_tacctid integer)
+RETURNS TABLE (StageID integer) LANGUAGE sql AS $$
+  SELECT COALESCE((SELECT d.StageID FROM Delinquencies d JOIN DelinquencyStages s ON s.StageID = d.StageID
+                   WHERE d.UnitAccountID = p_unitaccountid AND (COALESCE(p_tacctid, 0) = 0 OR d.TAcctID = p_tacctid) AND COALESCE(d.Closed, 0) = 0 AND NOT COALESCE(d.IsDeleted, false)
+                   ORDER BY s.DisplayOrder DESC LIMIT 1), 0);
+$$;
+
+-- DelinquencyProcessing (super advance): a delinquency moved to the given stage on the statement date.
+CREATE OR REPLACE FUNCTION SuperAdvanceDelinquency(p_stageid integer, p_delinquencyid integer, p_date timestamp, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE Delinquencies SET StageID = p_stageid, AsOfDate = p_date, LastModified = LOCALTIMESTAMP, ModifiedBy = p_userid
+  WHERE DelinquencyID = p_delinquencyid AND p_stageid > 0;
+  INSERT INTO DelinquencyActions (DelinquencyID, StageID, Action, ActionDate)
+  SELECT p_delinquencyid, p_stageid, 'Advanced to stage ' || COALESCE(s.StageName, ''), COALESCE(p_date, LOCALTIMESTAMP) FROM DelinquencyStages s WHERE s.StageID = p_stageid;
+$$;
+
+-- DelinquencyProcessing: single-step delinquencies are closed once their step ran.
+CREATE OR REPLACE FUNCTION CleanUpSingleStepDelinquencies()
+RETURNS void LANGUAGE sql AS $$
+  UPDATE Delinquencies d SET Closed = 1, DateClosed = LOCALTIMESTAMP
+  FROM DelinquencyProcesses p WHERE p.ProcessID = d.ProcessID AND p.SingleStepProcess AND COALESCE(d.Closed, 0) = 0
+    AND EXISTS (SELECT 1 FROM DelinquencyActions a WHERE a.DelinquencyID = d.DelinquencyID AND NOT COALESCE(a.IsDeleted, false));
+$$;
+
+-- frmDelinquency: after a save, web access of the homeowner account follows its open stages.
+CREATE OR REPLACE FUNCTION SetDelinquencyWebAccessByUnitAccount(p_unitaccountid integer, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE UnitAccounts SET WebAccessDisabled = EXISTS (
+    SELECT 1 FROM Delinquencies d JOIN DelinquencyStages s ON s.StageID = d.StageID
+    WHERE d.UnitAccountID = p_unitaccountid AND COALESCE(d.Closed, 0) = 0 AND NOT COALESCE(d.IsDeleted, false) AND COALESCE(s.DoNotAllowWebLogin, false))
+  WHERE UnitAccountID = p_unitaccountid;
+$$;
+
+-- Letters: everyone on a homeowner account a delinquency letter goes to, at the account's address.
+CREATE OR REPLACE FUNCTION GetAllDelinquencyLetterRecipients(p_unitaccountid integer)
+RETURNS TABLE (ContactID integer, UnitAccountID integer, FirstName varchar, LastName varchar, DisplayName varchar, MailingAddress1 varchar, MailingAddress2 varchar,
+               MailingUnitNumber varchar, MailingCity varchar, MailingState varchar, MailingZip varchar, DeliveryMethod integer)
+LANGUAGE sql AS $$
+  SELECT c.ContactID, l.UnitAccountID, c.FirstName, c.LastName, (COALESCE(c.FirstName || ' ', '') || COALESCE(c.LastName, ''))::varchar,
+         u.Address1, u.Address2, u.UnitNumber, u.City, u.State, u.ZipCode, 0
+  FROM LinkContactToUnitAccount l JOIN Contacts c ON c.ContactID = l.ContactID
+  JOIN UnitAccounts ua ON ua.UnitAccountID = l.UnitAccountID LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  WHERE l.UnitAccountID = p_unitaccountid AND NOT c.IsDeleted ORDER BY c.ContactID;
+$$;
+
+-- Open charges for late fees and delinquency: by client with a posting-code filter (the form
+-- builds it on t, ARTransactions), by client, by homeowner account.
+CREATE OR REPLACE FUNCTION payments_open_charges(p_clientid integer, p_unitaccountid integer, p_from timestamp, p_to timestamp)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, UnitID integer, GroupID integer, AccountNumber varchar, TAcctID integer, TacctName varchar,
+               PostingCodeID integer, PostingCode varchar, CostCenterID integer, PostingDate timestamp, Description varchar, Amount numeric(19,4), Balance numeric(19,4),
+               IsCurrent boolean, DelinquencyID integer, IsInterest boolean)
+LANGUAGE sql AS $$
+  SELECT o.ARTransactionID, o.ClientID, o.UnitAccountID, ua.UnitID, ua.GroupID, ua.AccountNumber, o.TAcctID, ta.TAcctName, o.PostingCodeID, pc.PostingCode,
+         o.CostCenterID, o.PostingDate, o.Description, o.Amount, o.OpenAmount, o.IsCurrent, t.DelinquencyID, o.IsInterest
+  FROM payments_open_items() o JOIN ARTransactions t ON t.ARTransactionID = o.ARTransactionID
+  LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = o.UnitAccountID LEFT JOIN TransactionAccounts ta ON ta.TAcctID = o.TAcctID
+  LEFT JOIN PostingCodes pc ON pc.PostingCodeID = o.PostingCodeID
+  WHERE o.Amount > 0 AND o.OpenAmount > 0 AND (p_clientid IS NULL OR o.ClientID = p_clientid) AND (p_unitaccountid IS NULL OR o.UnitAccountID = p_unitaccountid)
+    AND o.PostingDate >= COALESCE(p_from, '-infinity') AND o.PostingDate <= COALESCE(p_to, 'infinity')
+  ORDER BY ua.AccountNumber, o.PostingDate, o.ARTransactionID;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadOpenDelinquencyChargesByClientAndPC(p_clientid integer, p_from timestamp, p_to timestamp, p_pcfilter text)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, UnitID integer, GroupID integer, AccountNumber varchar, TAcctID integer, TacctName varchar,
+               PostingCodeID integer, PostingCode varchar, CostCenterID integer, PostingDate timestamp, Description varchar, Amount numeric(19,4), Balance numeric(19,4),
+               IsCurrent boolean, DelinquencyID integer, IsInterest boolean)
+LANGUAGE plpgsql AS $$
+BEGIN
+  RETURN QUERY EXECUTE 'SELECT t.* FROM payments_open_charges($1, NULL, $2, $3) t WHERE ' || COALESCE(NULLIF(trim(p_pcfilter), ''), 'true')
+    USING p_clientid, p_from, p_to;
+END $$;
+
+CREATE OR REPLACE FUNCTION LoadOpenDelinquencyChargesByClientShort(p_clientid integer)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, UnitID integer, GroupID integer, AccountNumber varchar, TAcctID integer, TacctName varchar,
+               PostingCodeID integer, PostingCode varchar, CostCenterID integer, PostingDate timestamp, Description varchar, Amount numeric(19,4), Balance numeric(19,4),
+               IsCurrent boolean, DelinquencyID integer, IsInterest boolean)
+LANGUAGE sql AS $$ SELECT * FROM payments_open_charges(p_clientid, NULL, NULL, NULL) $$;
+
+CREATE OR REPLACE FUNCTION LoadOpenDelinquencyChargesByUnitAccount(p_unitaccountid integer, p_clientid integer, p_postingdate timestamp, p_enddate timestamp)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, UnitID integer, GroupID integer, AccountNumber varchar, TAcctID integer, TacctName varchar,
+               PostingCodeID integer, PostingCode varchar, CostCenterID integer, PostingDate timestamp, Description varchar, Amount numeric(19,4), Balance numeric(19,4),
+               IsCurrent boolean, DelinquencyID integer, IsInterest boolean)
+LANGUAGE sql AS $$ SELECT * FROM payments_open_charges(p_clientid, p_unitaccountid, p_postingdate, p_enddate) $$;
+
+-- Late fees: each homeowner account's balance up to a date by transaction account.
+CREATE OR REPLACE FUNCTION LoadOpenBalancesByClientToDate(p_clientid integer, p_todate timestamp)
+RETURNS TABLE (UnitAccountID integer, UnitID integer, GroupID integer, AccountNumber varchar, TAcctID integer, Balance numeric(19,4), IsCurrent boolean)
+LANGUAGE sql AS $$
+  SELECT t.UnitAccountID, ua.UnitID, ua.GroupID, ua.AccountNumber, t.TAcctID, sum(t.Amount), COALESCE(ua.IsCurrent, true)
+  FROM ARTransactions t JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID
+  WHERE t.ClientID = p_clientid AND t.PostingDate <= COALESCE(p_todate, 'infinity') AND NOT COALESCE(t.IsDeleted, false)
+  GROUP BY t.UnitAccountID, ua.UnitID, ua.GroupID, ua.AccountNumber, t.TAcctID, ua.IsCurrent
+  ORDER BY ua.AccountNumber, t.TAcctID;
+$$;
+
+-- Late fees: each homeowner account's last payment on a transaction account up to a date.
+CREATE OR REPLACE FUNCTION LoadLastPaymentDataByClientByTAcct(p_clientid integer, p_todate timestamp, p_tacctid integer)
+RETURNS TABLE (UnitAccountID integer, TAcctID integer, LastPaymentDate timestamp, LastPaymentAmount numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT DISTINCT ON (t.UnitAccountID) t.UnitAccountID, t.TAcctID, t.PostingDate, -t.Amount
+  FROM ARTransactions t WHERE t.ClientID = p_clientid AND t.TAcctID = p_tacctid AND t.Amount < 0 AND t.PostingDate <= COALESCE(p_todate, 'infinity')
+    AND NOT COALESCE(t.IsDeleted, false) AND NOT COALESCE(t.Reversed, false)
+  ORDER BY t.UnitAccountID, t.PostingDate DESC, t.ARTransactionID DESC;
+$$;
+
+-- Late-fee exceptions of a client's accounts, and of one account (ucLateFeeExceptions).
+CREATE OR REPLACE FUNCTION GetLateFeeExceptionsByClient(p_clientid integer)
+RETURNS TABLE (ExceptionID integer, UnitAccountID integer, StartDate timestamp, EndDate timestamp, LateFee boolean, Interest boolean, Delinquency boolean, Reason varchar)
+LANGUAGE sql AS $$
+  SELECT e.ExceptionID, e.UnitAccountID, e.StartDate, e.EndDate, e.LateFee, e.Interest, e.Delinquency, e.Reason
+  FROM LateFeeExceptions e JOIN UnitAccounts ua ON ua.UnitAccountID = e.UnitAccountID
+  WHERE ua.ClientID = p_clientid AND NOT e.IsDeleted ORDER BY e.UnitAccountID, e.StartDate;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadLateFeeExceptions(p_unitaccountid integer)
+RETURNS TABLE (ExceptionID integer, UnitAccountID integer, StartDate timestamp, EndDate timestamp, LateFee boolean, Interest boolean, Delinquency boolean, Reason varchar,
+               CreatedBy integer, DateCreated timestamp)
+LANGUAGE sql AS $$
+  SELECT e.ExceptionID, e.UnitAccountID, e.StartDate, e.EndDate, e.LateFee, e.Interest, e.Delinquency, e.Reason, e.CreatedBy, e.DateCreated
+  FROM LateFeeExceptions e WHERE e.UnitAccountID = p_unitaccountid AND NOT e.IsDeleted ORDER BY e.StartDate DESC;
+$$;
+
+-- frmCollectionPolicy: a client's collection policy text.
+CREATE OR REPLACE FUNCTION LoadClientCollectionPolicy(p_clientid integer)
+RETURNS TABLE (CollectionPolicy text) LANGUAGE sql AS $$
+  SELECT c.CollectionPolicy FROM Clients c WHERE c.ClientID = p_clientid;
+$$;
+
+CREATE OR REPLACE FUNCTION SaveClientCollectionPolicy(p_clientid integer, p_collectionpolicy text)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE Clients SET CollectionPolicy = p_collectionpolicy WHERE ClientID = p_clientid;
+$$;
+
+-- Manual process reasons: the ID of a reason text (added when new); and frmManualProcessReason's save.
+CREATE OR REPLACE FUNCTION GetManualReasonID(p_reason varchar, p_userid integer)
+RETURNS TABLE (MRID integer) LANGUAGE plpgsql AS $$
+DECLARE id integer;
+BEGIN
+  SELECT r.ID INTO id FROM ManualProcessReasons r WHERE r.ReasonText = p_reason AND NOT r.IsDeleted ORDER BY r.ID LIMIT 1;
+  IF id IS NULL THEN
+    INSERT INTO ManualProcessReasons (ReasonText, CreatedBy) VALUES (p_reason, p_userid) RETURNING ManualProcessReasons.ID INTO id;
+  END IF;
+  RETURN QUERY SELECT id;
+END $$;
+
+CREATE OR REPLACE FUNCTION SaveManualProcessReason(p_id integer, p_reasontext varchar, p_isdeleted boolean)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE id integer := p_id;
+BEGIN
+  IF COALESCE(id, 0) = 0 THEN
+    INSERT INTO ManualProcessReasons (ReasonText, IsDeleted) VALUES (p_reasontext, COALESCE(p_isdeleted, false)) RETURNING ManualProcessReasons.ID INTO id;
+  ELSE
+    UPDATE ManualProcessReasons SET ReasonText = p_reasontext, IsDeleted = COALESCE(p_isdeleted, false) WHERE ManualProcessReasons.ID = id;
+  END IF;
+  RETURN QUERY SELECT id;
+END $$;
+
+-- Delinquency letter batches (frmBatchReprint): batches since a date; their letters; saving both.
+CREATE OR REPLACE FUNCTION LoadDelinquencyPrintBatches(p_sincedate timestamp)
+RETURNS TABLE (BatchID integer, BatchDate timestamp, CreatedUser varchar, LetterCount integer)
+LANGUAGE sql AS $$
+  SELECT b.BatchID, b.BatchDate, (COALESCE(e.FirstName || ' ', '') || COALESCE(e.LastName, ''))::varchar,
+         (SELECT count(*) FROM DelinquencyPrintBatchItems i WHERE i.BatchID = b.BatchID)::integer
+  FROM DelinquencyPrintBatches b LEFT JOIN Employees e ON e.EmployeeID = b.CreatedBy
+  WHERE b.BatchDate >= COALESCE(p_sincedate, '-infinity') ORDER BY b.BatchDate DESC;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadDelinquencyPrintBatchItems(p_batchid integer)
+RETURNS TABLE (BatchID integer, DelinquencyID integer, DelinquencyActionID integer, TemplateID integer, Template varchar, ClientID integer, ClientName varchar,
+               GroupID integer, AccountNumber varchar, DisplayName varchar, AsOfDate timestamp, TAcctID integer, SendToAllAddresses boolean, OverrideMailMatrix boolean, MailingType integer)
+LANGUAGE sql AS $$
+  SELECT i.BatchID, i.DelinquencyID, i.DelinquencyActionID, i.TemplateID, NULL::varchar, i.ClientID, c.ClientName, i.GroupID, ua.AccountNumber,
+         payments_owner_name(d.UnitAccountID), i.AsOfDate, i.TAcctID, i.SendToAllAddresses, i.OverrideMailMatrix, i.MailingType
+  FROM DelinquencyPrintBatchItems i LEFT JOIN Clients c ON c.ClientID = i.ClientID
+  LEFT JOIN Delinquencies d ON d.DelinquencyID = i.DelinquencyID LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = d.UnitAccountID
+  WHERE i.BatchID = p_batchid ORDER BY c.ClientName, ua.AccountNumber;
+$$;
+
+CREATE OR REPLACE FUNCTION SaveDelinquencyPrintBatch(p_rundate timestamp, p_userid integer)
+RETURNS TABLE (BatchID integer) LANGUAGE sql AS $$
+  INSERT INTO DelinquencyPrintBatches (BatchDate, CreatedBy) VALUES (p_rundate, p_userid) RETURNING BatchID;
+$$;
+
+CREATE OR REPLACE FUNCTION SaveDelinquencyPrintBatchItem(p_batchid integer, p_delinquencyid integer, p_delinquencyactionid integer, p_templateid integer, p_clientid integer,
+  p_groupid integer, p_asofdate timestamp, p_tacctid integer, p_sendtoalladdresses boolean, p_overridemailmatrix boolean, p_mailingtype integer, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  INSERT INTO DelinquencyPrintBatchItems (BatchID, DelinquencyID, DelinquencyActionID, TemplateID, ClientID, GroupID, AsOfDate, TAcctID, SendToAllAddresses,
+                                          OverrideMailMatrix, MailingType, CreatedBy)
+  VALUES (p_batchid, p_delinquencyid, p_delinquencyactionid, p_templateid, p_clientid, p_groupid, p_asofdate, p_tacctid, COALESCE(p_sendtoalladdresses, false),
+          COALESCE(p_overridemailmatrix, false), p_mailingtype, p_userid);
+$$;
+
+-- 002 frmDelinquencyProcess: how many notification processes (of a name; violation 0 or delinquency 1) there are.
+CREATE OR REPLACE FUNCTION GetCountNotificationProcesses(p_name varchar, p_type integer)
+RETURNS TABLE (ProcessCount integer) LANGUAGE sql AS $$
+  SELECT CASE WHEN p_type = 1
+              THEN (SELECT count(*) FROM DelinquencyProcesses p WHERE NOT p.IsDeleted AND (COALESCE(p_name, '') = '' OR p.ProcessName = p_name))
+              ELSE (SELECT count(*) FROM NotificationProcesses n WHERE NOT COALESCE(n.IsDeleted, false) AND (COALESCE(p_name, '') = '' OR n.ProcessName = p_name)) END::integer;
+$$;
+
+-- ===================================================================== interest and late fees
+
+-- 002 InterestProcess: one interest process; a client's processes (frmInterest, DelinquencyProcessing).
+CREATE OR REPLACE FUNCTION LoadInterestProcess(p_processid integer)
+RETURNS SETOF InterestProcesses LANGUAGE sql AS $$
+  SELECT * FROM InterestProcesses WHERE ProcessID = p_processid;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadInterestProcesses(p_clientid integer)
+RETURNS SETOF InterestProcesses LANGUAGE sql AS $$
+  SELECT * FROM InterestProcesses WHERE ClientID = p_clientid AND NOT IsDeleted ORDER BY ProcessName, ProcessID;
+$$;
+
+-- 002 InterestProcess.Save: inserts (ProcessID 0) or updates; output NewID.
+CREATE OR REPLACE FUNCTION SaveInterestProcess(p_processid integer, p_clientid integer, p_processname text, p_processdescription text, p_postingcodeid integer,
+  p_latedaycount integer, p_lagdaycount integer, p_percentage numeric, p_interval integer, p_minimumbalance numeric, p_costcenteroption integer,
+  p_costcenterid integer, p_isdeleted boolean, p_targetrunday integer, p_userid integer)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE id integer := p_processid;
+BEGIN
+  IF COALESCE(id, 0) = 0 THEN
+    INSERT INTO InterestProcesses (ClientID, ProcessName, ProcessDescription, PostingCodeID, LateDayCount, LagDayCount, Percentage, Interval, MinimumBalance,
+                                   CostCenterOption, CostCenterID, IsDeleted, TargetRunDay, CreatedBy)
+    VALUES (p_clientid, p_processname, p_processdescription, p_postingcodeid, COALESCE(p_latedaycount, 0), COALESCE(p_lagdaycount, 0), COALESCE(p_percentage, 0),
+            COALESCE(p_interval, 0), COALESCE(p_minimumbalance, 0), COALESCE(p_costcenteroption, 0), NULLIF(p_costcenterid, 0), COALESCE(p_isdeleted, false),
+            COALESCE(p_targetrunday, 0), p_userid)
+    RETURNING ProcessID INTO id;
+  ELSE
+    UPDATE InterestProcesses SET ClientID = p_clientid, ProcessName = p_processname, ProcessDescription = p_processdescription, PostingCodeID = p_postingcodeid,
+           LateDayCount = COALESCE(p_latedaycount, 0), LagDayCount = COALESCE(p_lagdaycount, 0), Percentage = COALESCE(p_percentage, 0), Interval = COALESCE(p_interval, 0),
+           MinimumBalance = COALESCE(p_minimumbalance, 0), CostCenterOption = COALESCE(p_costcenteroption, 0), CostCenterID = NULLIF(p_costcenterid, 0),
+           IsDeleted = COALESCE(p_isdeleted, false), TargetRunDay = COALESCE(p_targetrunday, 0), LastModified = LOCALTIMESTAMP
+    WHERE ProcessID = id;
+  END IF;
+  RETURN QUERY SELECT id;
+END $$;
+
+-- The charge posting codes an interest or late-fee process charges on.
+CREATE OR REPLACE FUNCTION GetLinkedPostingCodesByIP(p_processid integer)
+RETURNS TABLE (PostingCodeID integer) LANGUAGE sql AS $$
+  SELECT l.PostingCodeID FROM InterestProcess_PostingCodes l WHERE l.InterestProcessID = p_processid ORDER BY l.PostingCodeID;
+$$;
+
+CREATE OR REPLACE FUNCTION GetLinkedPostingCodesByLFP(p_processid integer)
+RETURNS TABLE (PostingCodeID integer) LANGUAGE sql AS $$
+  SELECT l.PostingCodeID FROM LateFeeProcess_PostingCodes l WHERE l.LateFeeProcessID = p_processid ORDER BY l.PostingCodeID;
+$$;
+
+-- 002 InterestProcess: the run processes an interest process belongs to.
+CREATE OR REPLACE FUNCTION LoadLinkedRunInterestProcesses(p_processid integer)
+RETURNS TABLE (RunProcessID integer) LANGUAGE sql AS $$
+  SELECT l.RunProcessID FROM LinkInterestProcessToInterestRunProcess l JOIN InterestRunProcesses r ON r.RunProcessID = l.RunProcessID AND NOT r.IsDeleted
+  WHERE l.ProcessID = p_processid ORDER BY l.RunProcessID;
+$$;
+
+-- frmConfigureRunInterestProcesses: a run process saved (0 inserts) and deleted.
+CREATE OR REPLACE FUNCTION SaveInterestRunProcess(p_runprocessid integer, p_processname varchar, p_description varchar, p_lastrun timestamp, p_userid integer)
+RETURNS TABLE (RunProcessID integer) LANGUAGE plpgsql AS $$
+DECLARE id integer := p_runprocessid;
+BEGIN
+  IF COALESCE(id, 0) = 0 THEN
+    INSERT INTO InterestRunProcesses (ProcessName, Description, LastRun, CreatedBy) VALUES (p_processname, p_description, p_lastrun, p_userid)
+    RETURNING InterestRunProcesses.RunProcessID INTO id;
+  ELSE
+    UPDATE InterestRunProcesses SET ProcessName = p_processname, Description = p_description, LastRun = p_lastrun, LastModified = LOCALTIMESTAMP
+    WHERE InterestRunProcesses.RunProcessID = id;
+  END IF;
+  RETURN QUERY SELECT id;
+END $$;
+
+CREATE OR REPLACE FUNCTION DeleteInterestRunProcess(p_runprocessid integer, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  DELETE FROM LinkInterestProcessToInterestRunProcess WHERE RunProcessID = p_runprocessid;
+  UPDATE InterestRunProcesses SET IsDeleted = true, LastModified = LOCALTIMESTAMP WHERE RunProcessID = p_runprocessid;
+$$;
+
+-- DelinquencyProcessing.RunInterestProcess: a client's charges posted in a period with what was
+-- applied to them (TotalAP), when interest was last charged on them, and the home and owner.
+CREATE OR REPLACE FUNCTION LoadOpenChargesByClientWithAppliedInterestToDate(p_clientid integer, p_from timestamp, p_to timestamp)
+RETURNS TABLE (ARTransactionID integer, ClientID integer, ClientName varchar, UnitAccountID integer, AccountNumber varchar, IsCurrent boolean, TAcctID integer, TAcctName varchar,
+               PostingCodeID integer, CostCenterID integer, PostingDate timestamp, Description varchar, Amount numeric(19,4), TotalAP numeric(19,4),
+               LastInterestPostDate timestamp, FirstName1 varchar, LastName1 varchar, DisplayName varchar, Address1 varchar, LotNumber integer, UnitNumber varchar,
+               GroupName varchar, DelinquencyStatus varchar)
+LANGUAGE sql AS $$
+  SELECT t.ARTransactionID, t.ClientID, c.ClientName, t.UnitAccountID, ua.AccountNumber, COALESCE(ua.IsCurrent, true), t.TAcctID, ta.TAcctName,
+         t.PostingCodeID, t.CCID, t.PostingDate, t.Description, t.Amount,
+         COALESCE((SELECT sum(a.Amount) FROM AppliedPayments a WHERE a.ARTransChargeID = t.ARTransactionID AND NOT COALESCE(a.IsDeleted, false)), 0),
+         (SELECT max(i.ProcessingDate) FROM AppliedInterest i WHERE i.ARTransactionID = t.ARTransactionID),
+         ct.FirstName, ct.LastName, payments_owner_name(t.UnitAccountID), u.Address1, u.LotNumber, u.UnitNumber, g.GroupName,
+         (SELECT s.StageName FROM Delinquencies d JOIN DelinquencyStages s ON s.StageID = d.StageID
+          WHERE d.UnitAccountID = t.UnitAccountID AND COALESCE(d.Closed, 0) = 0 AND NOT COALESCE(d.IsDeleted, false) ORDER BY s.DisplayOrder DESC LIMIT 1)
+  FROM ARTransactions t JOIN Clients c ON c.ClientID = t.ClientID
+  JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID LEFT JOIN Units u ON u.UnitID = ua.UnitID LEFT JOIN Groups g ON g.GroupID = ua.GroupID
+  LEFT JOIN TransactionAccounts ta ON ta.TAcctID = t.TAcctID
+  LEFT JOIN LATERAL (SELECT x.* FROM LinkContactToUnitAccount l JOIN Contacts x ON x.ContactID = l.ContactID WHERE l.UnitAccountID = t.UnitAccountID ORDER BY x.ContactID LIMIT 1) ct ON true
+  WHERE t.ClientID = p_clientid AND t.Amount > 0 AND NOT COALESCE(t.Reversed, false) AND COALESCE(t.ReversalID, 0) = 0 AND NOT COALESCE(t.IsDeleted, false)
+    AND t.PostingDate BETWEEN COALESCE(p_from, '-infinity') AND COALESCE(p_to, 'infinity')
+  ORDER BY ua.AccountNumber, t.PostingDate, t.ARTransactionID;
+$$;
+
+-- DelinquencyProcessing.RunInterestProcess: the applications to a client's charges with the date of the payment.
+CREATE OR REPLACE FUNCTION LoadAppliedPaymentsForOpenCharges(p_clientid integer)
+RETURNS TABLE (ARTransactionID integer, PaymentARTransactionID integer, Amount numeric(19,4), PaymentDate timestamp)
+LANGUAGE sql AS $$
+  SELECT a.ARTransChargeID, a.ARTransPaymentID, a.Amount, COALESCE(p.PostingDate, a.PostingDate)
+  FROM AppliedPayments a JOIN ARTransactions t ON t.ARTransactionID = a.ARTransChargeID LEFT JOIN ARTransactions p ON p.ARTransactionID = a.ARTransPaymentID
+  WHERE t.ClientID = p_clientid AND NOT COALESCE(a.IsDeleted, false)
+  ORDER BY a.ARTransChargeID, 4;
+$$;
+
+-- DelinquencyProcessing (interest posted): interest charged on a charge up to the processing date.
+CREATE OR REPLACE FUNCTION PostAppliedInterestEntry(p_artransactionid integer, p_interestartransactionid integer, p_processingdate timestamp, p_unitaccountid integer,
+  p_clientid integer, p_amount numeric, p_userid integer)
+RETURNS void LANGUAGE sql AS $$
+  INSERT INTO AppliedInterest (ARTransactionID, InterestARTransactionID, ProcessingDate, UnitAccountID, ClientID, Amount, CreatedBy)
+  VALUES (p_artransactionid, p_interestartransactionid, p_processingdate, p_unitaccountid, p_clientid, p_amount, p_userid);
+  UPDATE ARTransactions SET InterestApplied = true WHERE ARTransactionID = p_artransactionid;
+  UPDATE ARTransactions SET IsInterest = true WHERE ARTransactionID = p_interestartransactionid;
+$$;
+
+-- 002 LateFeeProcess.Save: inserts (ProcessID 0) or updates; output NewID.
+CREATE OR REPLACE FUNCTION SaveLateFeeProcess(p_processid integer, p_clientid integer, p_processname varchar, p_processdescription varchar, p_postingcodeid integer,
+  p_latedaycount integer, p_lagdaycount integer, p_latefee numeric, p_percentage numeric, p_feetype integer, p_minimumbalance numeric, p_oncepermonth boolean,
+  p_isdeleted boolean, p_userid integer)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE id integer := p_processid;
+BEGIN
+  IF COALESCE(id, 0) = 0 THEN
+    INSERT INTO LateFeeProcesses (ClientID, ProcessName, ProcessDescription, PostingCodeID, LateDayCount, LagDayCount, LateFee, Percentage, FeeType, MinimumBalance,
+                                  OncePerMonth, IsDeleted, CreatedBy)
+    VALUES (p_clientid, p_processname, p_processdescription, p_postingcodeid, COALESCE(p_latedaycount, 0), COALESCE(p_lagdaycount, 0), COALESCE(p_latefee, 0),
+            COALESCE(p_percentage, 0), COALESCE(p_feetype, 0), COALESCE(p_minimumbalance, 0), COALESCE(p_oncepermonth, false), COALESCE(p_isdeleted, false), p_userid)
+    RETURNING ProcessID INTO id;
+  ELSE
+    UPDATE LateFeeProcesses SET ClientID = p_clientid, ProcessName = p_processname, ProcessDescription = p_processdescription, PostingCodeID = p_postingcodeid,
+           LateDayCount = COALESCE(p_latedaycount, 0), LagDayCount = COALESCE(p_lagdaycount, 0), LateFee = COALESCE(p_latefee, 0), Percentage = COALESCE(p_percentage, 0),
+           FeeType = COALESCE(p_feetype, 0), MinimumBalance = COALESCE(p_minimumbalance, 0), OncePerMonth = COALESCE(p_oncepermonth, false),
+           IsDeleted = COALESCE(p_isdeleted, false), LastModified = LOCALTIMESTAMP
+    WHERE ProcessID = id;
+  END IF;
+  RETURN QUERY SELECT id;
+END $$;
+
+-- Batches: a new batch number of a batch type (deposit entry, delinquency, rental owner transfers...).
+CREATE OR REPLACE FUNCTION GetNextBatchID(p_batchtypeid integer, p_description text, p_batchdate timestamp, p_supportingtext text, p_userid integer)
+RETURNS TABLE (BatchID integer) LANGUAGE sql AS $$
+  INSERT INTO Batches (BatchTypeID, Description, BatchDate, SupportingText, CreatedBy) VALUES (p_batchtypeid, p_description, p_batchdate, p_supportingtext, p_userid)
+  RETURNING BatchID;
+$$;
+
+-- frmDelinquency / frmManualProcessReason: the reasons a delinquency may be processed by hand only.
+CREATE OR REPLACE FUNCTION LoadManualReasons()
+RETURNS TABLE (ManualReasonID integer, ManualProcessReason varchar) LANGUAGE sql AS $$
+  SELECT r.ID, r.ReasonText FROM ManualProcessReasons r WHERE NOT r.IsDeleted ORDER BY r.ReasonText;
+$$;
+
+-- DelinquencyProcessing: every client's overrides of delinquency processes (excluded, balances, days).
+CREATE OR REPLACE FUNCTION LoadClientProcessOverrides()
+RETURNS SETOF DelinquencyOverrides LANGUAGE sql AS $$
+  SELECT * FROM DelinquencyOverrides WHERE StageID IS NULL AND NOT COALESCE(IsDeleted, false) ORDER BY ClientID, ProcessID;
+$$;
