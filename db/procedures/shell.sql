@@ -85,7 +85,7 @@ $$;
 CREATE OR REPLACE FUNCTION LoadStub_Divisions(UserID integer)
 RETURNS TABLE (DivisionID integer, Name varchar, ParentID integer, DivisionType integer, DivisionTypeText varchar, MainModule integer)
 LANGUAGE sql STABLE AS $$
-  SELECT d.DivisionID, d.Name, d.ParentID, d.DivisionType, t.DivisionTypeText, d.MainModule
+  SELECT d.DivisionID, d.Name, d.ParentID, d.DivisionType, t.DivisionType, d.MainModule
   FROM Divisions d LEFT JOIN DivisionTypes t ON t.DivisionTypeID = d.DivisionType
   WHERE NOT d.IsDeleted ORDER BY d.Name
 $$;
@@ -114,7 +114,7 @@ $$;
 -- DataCore.Groups.LoadStubs: "EXEC LoadStub_Groups <UserID>" -> the group stub rows (Group(dr, True)).
 CREATE OR REPLACE FUNCTION LoadStub_Groups(UserID integer)
 RETURNS TABLE (GroupID integer, ClientID integer, ParentID integer, ParentType integer, GroupName varchar, GroupCode varchar, GroupType integer,
-  UnitNamePlural varchar, UnitNameSingular varchar, UnitUniqueField integer, UnitUniqueName varchar, CostCenterID integer)
+  UnitNamePlural varchar, UnitNameSingular varchar, UnitUniqueField varchar, UnitUniqueName varchar, CostCenterID integer)
 LANGUAGE sql STABLE AS $$
   SELECT g.GroupID, g.ClientID, g.ParentID, g.ParentType, g.GroupName, g.GroupCode, g.GroupType,
     g.UnitNamePlural, g.UnitNameSingular, g.UnitUniqueField, g.UnitUniqueName, g.CostCenterID
@@ -248,7 +248,8 @@ $$;
 
 -- The homeowner rows the searches filter: each account of a home with its contacts, client,
 -- group and division (shared by Search and LoadSearchData_Contacts).
-CREATE OR REPLACE VIEW shell_SearchRows AS
+DROP VIEW IF EXISTS shell_SearchRows CASCADE;
+CREATE VIEW shell_SearchRows AS
   SELECT d.DivisionID, d.Name AS DivisionName, cl.ClientID, cl.ClientName, cl.ClientCode, cl.LegalName, g.GroupID, g.GroupName, g.GroupCode,
     u.UnitID, a.UnitAccountID, c.ContactID,
     trim(COALESCE(c.FirstName, '') || ' ' || COALESCE(c.LastName, '')) AS Owner, c.FirstName, c.LastName,
@@ -260,7 +261,7 @@ CREATE OR REPLACE VIEW shell_SearchRows AS
     JOIN Clients cl ON cl.ClientID = a.ClientID AND NOT cl.IsDeleted
     LEFT JOIN Groups g ON g.GroupID = COALESCE(u.GroupID, a.GroupID)
     LEFT JOIN Divisions d ON d.DivisionID = CASE WHEN cl.ParentType = 0 AND cl.ParentID > 0 THEN cl.ParentID ELSE cl.DivisionID END
-    LEFT JOIN LinkContactToUnitAccount l ON l.UnitAccountID = a.UnitAccountID
+    LEFT JOIN LinkContactToUnitAccount l ON l.UnitAccountID = a.UnitAccountID AND NOT l.IsDeleted
     LEFT JOIN Contacts c ON c.ContactID = l.ContactID AND NOT c.IsDeleted
   WHERE NOT a.IsDeleted;
 
@@ -334,9 +335,10 @@ $$;
 -- ucSearchGL.LoadData: "EXEC LoadSearchData_GLAccounts <ClientID>" -> the client's GL accounts (AccountID,
 -- AccountNumber, AccountName, AccountType, Description).
 CREATE OR REPLACE FUNCTION LoadSearchData_GLAccounts(ClientID integer)
-RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar, AccountName varchar, AccountType integer, Description text)
+RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, Description text)
 LANGUAGE sql STABLE AS $$
-  SELECT a.AccountID, a.ClientID, a.AccountNumber, a.AccountName, a.AccountType, a.Description FROM Accounts a
+  SELECT a.AccountID, a.ClientID, a.AccountNumber, a.AccountName, t.AccountType, a.Description FROM Accounts a
+    LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
   WHERE a.ClientID = $1 AND NOT a.IsDeleted ORDER BY a.AccountNumber
 $$;
 
@@ -345,7 +347,7 @@ $$;
 -- ucCompany / ucClient / ucAcct / frmFactSheet: "EXEC LoadFactSheetItems <DashboardLevel>, <ItemID>, <UserID>" -> the
 -- level's fact sheet items, each with its Value read from SourceTable.SourceColumn of the item (row SourceIDColumn =
 -- ItemID), and the employee's choices (Show, ShowOnDashboard, UserPreferenceIsNull when none is stored).
-CREATE OR REPLACE FUNCTION LoadFactSheetItems(DashboardLevel integer, ItemID integer, UserID integer)
+CREATE OR REPLACE FUNCTION LoadFactSheetItems(p_DashboardLevel integer, p_ItemID integer, p_UserID integer)
 RETURNS TABLE (ID integer, Field varchar, Value text, Dashboard boolean, DisplayOrder integer, Mobile boolean, API boolean, Edit boolean,
   Editable boolean, SourceTable varchar, SourceColumn varchar, SourceIDColumn varchar, SourceID integer, JoinTable varchar, JoinColumn varchar,
   JoinIDColumn varchar, StoredProc varchar, CFTypeID integer, DashboardLevel integer, Show boolean, ShowOnDashboard boolean, ShowOnFactSheet boolean,
@@ -359,7 +361,7 @@ BEGIN
     v := NULL;
     IF COALESCE(r.SourceTable, '') <> '' AND COALESCE(r.SourceColumn, '') <> '' AND COALESCE(r.SourceIDColumn, '') <> '' THEN
       BEGIN
-        EXECUTE format('SELECT (%I)::text FROM %I WHERE %I = $1 LIMIT 1', r.SourceColumn, r.SourceTable, r.SourceIDColumn) INTO v USING $2;
+        EXECUTE format('SELECT (%I)::text FROM %I WHERE %I = $1 LIMIT 1', lower(r.SourceColumn), lower(r.SourceTable), lower(r.SourceIDColumn)) INTO v USING $2;
       EXCEPTION WHEN others THEN v := NULL;
       END;
     END IF;
@@ -409,9 +411,9 @@ $$;
 -- ===== Users, roles and employees (frmUsers, frmRoles, employee lists) =====
 
 -- The employee rows the program's Employee(dr, ds) reads, with the login's user name and password.
-CREATE OR REPLACE VIEW shell_EmployeeRows AS
-  SELECT e.*, l.Username, l.Password, trim(COALESCE(e.FirstName, '') || ' ' || COALESCE(e.LastName, '')) AS FullName,
-    (SELECT max(g.UsageDate) FROM EmployeeUsageLog g WHERE g.EmployeeID = e.EmployeeID) AS LastLoggedIn
+DROP VIEW IF EXISTS shell_EmployeeRows CASCADE;
+CREATE VIEW shell_EmployeeRows AS
+  SELECT e.*, l.Username, l.Password, trim(COALESCE(e.FirstName, '') || ' ' || COALESCE(e.LastName, '')) AS FullName
   FROM Employees e LEFT JOIN Logins l ON l.UserType = 0 AND l.RefID = e.EmployeeID AND NOT l.IsDeleted
   WHERE NOT e.IsDeleted;
 
@@ -529,3 +531,320 @@ CREATE OR REPLACE FUNCTION UpdatePassword(RefID integer, UserType integer, NewPa
 LANGUAGE sql AS $$
   UPDATE Logins l SET Password = $3 WHERE l.RefID = $1 AND l.UserType = $2 AND NOT l.IsDeleted
 $$;
+
+-- ===== API configuration (frmAPIConfig, frmAPIAdvanced, frmAPIAdvanced2) =====
+
+-- frmAPIConfig: "EXEC LoadAPIUsers" -> the API users with their login's Username and Password.
+CREATE OR REPLACE FUNCTION LoadAPIUsers()
+RETURNS TABLE (APIUserID integer, APIUserName varchar, APICode varchar, Active boolean, APIUserState integer, LoginID integer, Username varchar,
+  Password varchar, ContactName varchar, ContactEmail varchar, ContactPhone varchar, AllAreas boolean, AllClients boolean, ReadOnly boolean, LastUseDate timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT a.APIUserID, a.APIUserName, a.APICode, a.Active, a.APIUserState, l.LoginID, l.Username, l.Password, a.ContactName, a.ContactEmail,
+    a.ContactPhone, a.AllAreas, a.AllClients, a.ReadOnly, a.LastUseDate
+  FROM APIUsers a LEFT JOIN Logins l ON l.LoginID = a.LoginID AND NOT l.IsDeleted
+  WHERE NOT a.IsDeleted ORDER BY a.APIUserName
+$$;
+
+-- frmAPIConfig.Save: "EXEC SaveAPIUser id (0: new), name, code, active, state, username, password, userID, contact name,
+-- e-mail, phone" saves the user and its login (none for the pass-through state, username '').
+CREATE OR REPLACE FUNCTION SaveAPIUser(p_APIUserID integer, p_APIUserName varchar, p_APICode varchar, p_Active boolean, p_APIUserState integer,
+  p_Username varchar, p_Password varchar, p_UserID integer, p_ContactName varchar, p_ContactEmail varchar, p_ContactPhone varchar)
+RETURNS TABLE (APIUserID integer)
+LANGUAGE plpgsql AS $$
+DECLARE id integer := p_APIUserID; lid integer;
+BEGIN
+  IF COALESCE(id, 0) = 0 THEN
+    INSERT INTO APIUsers (APIUserName, APICode, Active, APIUserState, ContactName, ContactEmail, ContactPhone, CreatedBy)
+    VALUES (p_APIUserName, p_APICode, p_Active, p_APIUserState, p_ContactName, p_ContactEmail, p_ContactPhone, p_UserID) RETURNING APIUsers.APIUserID INTO id;
+  ELSE
+    UPDATE APIUsers a SET APIUserName = p_APIUserName, APICode = p_APICode, Active = p_Active, APIUserState = p_APIUserState,
+      ContactName = p_ContactName, ContactEmail = p_ContactEmail, ContactPhone = p_ContactPhone, LastModified = LOCALTIMESTAMP, ModifiedBy = p_UserID
+    WHERE a.APIUserID = id;
+  END IF;
+  SELECT a.LoginID INTO lid FROM APIUsers a WHERE a.APIUserID = id;
+  IF COALESCE(p_Username, '') = '' THEN
+    UPDATE Logins l SET IsDeleted = true WHERE l.LoginID = lid;
+    UPDATE APIUsers a SET LoginID = NULL WHERE a.APIUserID = id;
+  ELSIF lid IS NULL THEN
+    INSERT INTO Logins (Username, Password, UserType, RefID) VALUES (p_Username, p_Password, 4, id) RETURNING Logins.LoginID INTO lid;
+    UPDATE APIUsers a SET LoginID = lid WHERE a.APIUserID = id;
+  ELSE
+    UPDATE Logins l SET Username = p_Username, Password = p_Password, IsDeleted = false WHERE l.LoginID = lid;
+  END IF;
+  APIUserID := id;
+  RETURN NEXT;
+END $$;
+
+-- frmAPIConfig: "EXEC DeleteAPIUser apiUserID, userID" flags the user and its login deleted.
+CREATE OR REPLACE FUNCTION DeleteAPIUser(APIUserID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Logins l SET IsDeleted = true WHERE l.LoginID = (SELECT a.LoginID FROM APIUsers a WHERE a.APIUserID = $1);
+  UPDATE APIUsers a SET IsDeleted = true, LastModified = LOCALTIMESTAMP, ModifiedBy = $2 WHERE a.APIUserID = $1;
+$$;
+
+-- frmAPIConfig: "EXEC SetAllAPIUserActiveFlag active, userID" switches every API user on or off.
+CREATE OR REPLACE FUNCTION SetAllAPIUserActiveFlag(Active boolean, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE APIUsers a SET Active = $1, LastModified = LOCALTIMESTAMP, ModifiedBy = $2 WHERE NOT a.IsDeleted
+$$;
+
+-- frmAPIAdvanced: "EXEC LoadAPIMethods" -> APIMethodID, APIMethod, Description, Type.
+CREATE OR REPLACE FUNCTION LoadAPIMethods() RETURNS TABLE (APIMethodID integer, APIMethod varchar, Description text, Type integer)
+LANGUAGE sql STABLE AS $$
+  SELECT m.APIMethodID, m.APIMethod, m.Description, m.Type FROM APIMethods m ORDER BY m.APIMethod
+$$;
+
+-- frmAPIAdvanced: "EXEC LoadAPIUserToAPIMethods <APIUserID>" -> the APIMethodID rows the user is denied.
+CREATE OR REPLACE FUNCTION LoadAPIUserToAPIMethods(APIUserID integer) RETURNS TABLE (APIUserID integer, APIMethodID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT l.APIUserID, l.APIMethodID FROM LinkAPIUserToAPIMethod l WHERE l.APIUserID = $1 ORDER BY l.APIMethodID
+$$;
+
+-- frmAPIAdvanced: "EXEC DeleteLinksToAPIUser <APIUserID>" clears the denied methods before they are set again.
+CREATE OR REPLACE FUNCTION DeleteLinksToAPIUser(APIUserID integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM LinkAPIUserToAPIMethod l WHERE l.APIUserID = $1
+$$;
+
+-- frmAPIAdvanced: "EXEC SetLinkToAPIUser apiUserID, apiMethodID" denies the method.
+CREATE OR REPLACE FUNCTION SetLinkToAPIUser(APIUserID integer, APIMethodID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO LinkAPIUserToAPIMethod (APIUserID, APIMethodID) SELECT $1, $2
+  WHERE NOT EXISTS (SELECT 1 FROM LinkAPIUserToAPIMethod l WHERE l.APIUserID = $1 AND l.APIMethodID = $2)
+$$;
+
+-- frmAPIAdvanced2: "EXEC LoadAPIAreas" -> APIAreaID, ParentID, AreaName (the area tree).
+CREATE OR REPLACE FUNCTION LoadAPIAreas() RETURNS TABLE (APIAreaID integer, ParentID integer, AreaName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.APIAreaID, a.ParentID, a.AreaName FROM APIAreas a ORDER BY a.AreaName
+$$;
+
+-- frmAPIAdvanced2: "EXEC LoadAPIUserAreas <APIUserID>" -> the APIAreaID rows the user may reach.
+CREATE OR REPLACE FUNCTION LoadAPIUserAreas(APIUserID integer) RETURNS TABLE (APIAreaID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT l.APIAreaID FROM LinkAPIUserToAPIArea l WHERE l.APIUserID = $1 ORDER BY l.APIAreaID
+$$;
+
+-- frmAPIAdvanced2: "EXEC LoadAPIUserClients <APIUserID>" -> the ClientID rows the user may reach.
+CREATE OR REPLACE FUNCTION LoadAPIUserClients(APIUserID integer) RETURNS TABLE (ClientID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT l.ClientID FROM LinkAPIUserToClient l WHERE l.APIUserID = $1 ORDER BY l.ClientID
+$$;
+
+-- frmAPIAdvanced2: "EXEC SetAPIUserToAreaLinks apiUserID, areaID, checked" links or unlinks the area.
+CREATE OR REPLACE FUNCTION SetAPIUserToAreaLinks(APIUserID integer, APIAreaID integer, IsSet boolean) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM LinkAPIUserToAPIArea l WHERE l.APIUserID = $1 AND l.APIAreaID = $2;
+  INSERT INTO LinkAPIUserToAPIArea (APIUserID, APIAreaID) SELECT $1, $2 WHERE $3;
+$$;
+
+-- frmAPIAdvanced2: "EXEC SetAPIUserToClientLinks apiUserID, clientID, checked" links or unlinks the client.
+CREATE OR REPLACE FUNCTION SetAPIUserToClientLinks(APIUserID integer, ClientID integer, IsSet boolean) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM LinkAPIUserToClient l WHERE l.APIUserID = $1 AND l.ClientID = $2;
+  INSERT INTO LinkAPIUserToClient (APIUserID, ClientID) SELECT $1, $2 WHERE $3;
+$$;
+
+-- ===== Client lists, divisions and company tools =====
+
+-- frmAPIAdvanced2 and the client pickers: "EXEC LoadActiveClientList" -> ClientID, ClientName of the clients in use.
+CREATE OR REPLACE FUNCTION LoadActiveClientList() RETURNS TABLE (ClientID integer, ClientName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName FROM Clients c WHERE NOT c.IsDeleted AND NOT c.InActive ORDER BY c.ClientName
+$$;
+
+-- frmClientList: "EXEC LoadClientList <UserID>, <DivisionID>" -> the clients (of the division, or all for 0) with their
+-- division's Name and their Manager.
+CREATE OR REPLACE FUNCTION LoadClientList(UserID integer, DivisionID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, ClientCode varchar, DivisionID integer, Name varchar, ManagerID integer, Manager text)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName, c.ClientCode, c.DivisionID, d.Name, c.ManagerID, trim(COALESCE(e.FirstName, '') || ' ' || COALESCE(e.LastName, ''))
+  FROM Clients c LEFT JOIN Divisions d ON d.DivisionID = c.DivisionID LEFT JOIN Employees e ON e.EmployeeID = c.ManagerID
+  WHERE NOT c.IsDeleted AND ($2 = 0 OR c.DivisionID = $2) ORDER BY d.Name, c.ClientName
+$$;
+
+-- Division pickers and client listings: "EXEC LoadDivisions <UserID>, <ParentID>" -> DivisionID, Name, ParentID, ChildCount
+-- (clients), DivChildCount (sub-divisions); every division for parent 0, else the parent's sub-divisions.
+CREATE OR REPLACE FUNCTION LoadDivisions(UserID integer, ParentID integer)
+RETURNS TABLE (DivisionID integer, Name varchar, ParentID integer, DivisionType integer, MainModule integer, ChildCount bigint, DivChildCount bigint)
+LANGUAGE sql STABLE AS $$
+  SELECT d.DivisionID, d.Name, d.ParentID, d.DivisionType, d.MainModule,
+    (SELECT count(*) FROM Clients c WHERE NOT c.IsDeleted AND c.DivisionID = d.DivisionID),
+    (SELECT count(*) FROM Divisions s WHERE NOT s.IsDeleted AND s.ParentID = d.DivisionID)
+  FROM Divisions d WHERE NOT d.IsDeleted AND ($2 = 0 OR d.ParentID = $2) ORDER BY d.Name
+$$;
+
+-- frmSetDriveOrder: "EXEC [SetDriveOrder] unitID, order, userID" stores the home's place on the drive route.
+CREATE OR REPLACE FUNCTION SetDriveOrder(UnitID integer, DriveOrder integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Units u SET DriveOrder = $2 WHERE u.UnitID = $1
+$$;
+
+-- frmMappingTypes: LoadMVCMappingTypes -> ClientID, ClientName, MapType of each client.
+CREATE OR REPLACE FUNCTION LoadMVCMappingTypes() RETURNS TABLE (ClientID integer, ClientName varchar, MapType integer)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName, c.MapType FROM Clients c WHERE NOT c.IsDeleted ORDER BY c.ClientName
+$$;
+
+-- frmMappingTypes: "EXEC [SaveMVCMappingType] clientID, mapType, userID".
+CREATE OR REPLACE FUNCTION SaveMVCMappingType(ClientID integer, MapType integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Clients c SET MapType = $2 WHERE c.ClientID = $1
+$$;
+
+-- frmPhoneEmailTool and the data import: "EXEC LoadPhoneTypes" -> PhoneTypeID, PhoneType.
+CREATE OR REPLACE FUNCTION LoadPhoneTypes() RETURNS TABLE (PhoneTypeID integer, PhoneType varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT p.PhoneTypeID, p.PhoneType FROM PhoneTypes p WHERE NOT p.IsDeleted ORDER BY p.PhoneTypeID
+$$;
+
+-- frmChangeDivisionInfo: "EXEC LoadDivisionTypes" -> DivisionTypeID, DivisionType.
+CREATE OR REPLACE FUNCTION LoadDivisionTypes() RETURNS TABLE (DivisionTypeID integer, DivisionType varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT t.DivisionTypeID, t.DivisionType FROM DivisionTypes t ORDER BY t.DivisionType
+$$;
+
+-- frmChangeDivisionInfo: InsertDivisionType @UserID, @DivisionType; @NewID out.
+CREATE OR REPLACE FUNCTION InsertDivisionType(UserID integer, DivisionType varchar, OUT NewID integer)
+LANGUAGE sql AS $$
+  INSERT INTO DivisionTypes (DivisionType) VALUES ($2) RETURNING DivisionTypeID
+$$;
+
+-- frmChangeDivisionInfo: "EXEC CountDivisionsWithDivisionType <DivisionTypeID>" -> the divisions of that type.
+CREATE OR REPLACE FUNCTION CountDivisionsWithDivisionType(DivisionTypeID integer) RETURNS integer
+LANGUAGE sql STABLE AS $$
+  SELECT count(*)::integer FROM Divisions d WHERE d.DivisionType = $1 AND NOT d.IsDeleted
+$$;
+
+-- frmChangeDivisionInfo: "EXEC UpdateDivisionsWithDivisionType newTypeID, oldTypeID, userID" moves the divisions of the
+-- old type to the new one.
+CREATE OR REPLACE FUNCTION UpdateDivisionsWithDivisionType(NewDivisionType integer, OldDivisionType integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Divisions d SET DivisionType = $1, LastModified = LOCALTIMESTAMP, ModifiedBy = $3 WHERE d.DivisionType = $2
+$$;
+
+-- MiniGlobals.CustomerID: "EXEC LoadCustomerID" -> the stored (ENCRYPT64) customer ID ('' when none).
+CREATE OR REPLACE FUNCTION LoadCustomerID() RETURNS TABLE (CustomerID text)
+LANGUAGE sql STABLE AS $$
+  SELECT s.SettingValue FROM Settings s WHERE s.SettingName = 'CustomerID' ORDER BY s.SettingID LIMIT 1
+$$;
+
+-- MiniGlobals.CustomerID: "EXEC SaveCustomerID '<ENCRYPT64 value>'" stores it.
+CREATE OR REPLACE FUNCTION SaveCustomerID(CustomerID varchar) RETURNS void
+LANGUAGE sql AS $$
+  SELECT SetSettingValue('CustomerID', $1)
+$$;
+
+-- The e-mail senders: "EXEC [GetEmployeeEmailAddress] <EmployeeID>" -> the employee's e-mail address.
+CREATE OR REPLACE FUNCTION GetEmployeeEmailAddress(EmployeeID integer) RETURNS TABLE (Email varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT e.Email::varchar FROM Employees e WHERE e.EmployeeID = $1
+$$;
+
+-- ===== Labels of a group (frmDXMainTreeView, AddLabelInfo) =====
+
+-- The contacts of a group's current accounts with both addresses (the contact's mailing address, the home's
+-- Unit* address), for the label lists.
+DROP VIEW IF EXISTS shell_LabelRows CASCADE;
+CREATE VIEW shell_LabelRows AS
+  SELECT u.GroupID, g.GroupName, cl.ClientCode, a.AccountNumber, u.LotNumber, u.ParcelNumber,
+    COALESCE(c.DisplayName, trim(COALESCE(c.FirstName, '') || ' ' || COALESCE(c.LastName, ''))) AS DisplayName, c.FirstName1, c.LastName,
+    c.InCareOf, CASE WHEN c.SameAsUnit THEN u.Address1 ELSE c.Address1 END AS Address1, CASE WHEN c.SameAsUnit THEN u.Address2 ELSE c.Address2 END AS Address2,
+    CASE WHEN c.SameAsUnit THEN u.City ELSE c.City END AS City, CASE WHEN c.SameAsUnit THEN u.State ELSE c.State END AS State,
+    CASE WHEN c.SameAsUnit THEN u.ZipCode ELSE c.ZipCode END AS ZipCode, CASE WHEN c.SameAsUnit THEN u.Country ELSE c.Country END AS Country,
+    u.UnitNumber, u.Address1 AS UnitAddress1, u.Address2 AS UnitAddress2, u.City AS UnitCity, u.State AS UnitState, u.ZipCode AS UnitZipCode,
+    u.UnitNumber AS UnitUnitNumber, u.Country AS UnitCountry, false AS IsACH,
+    COALESCE(l.IsOwner, false) AS IsOwner, COALESCE(l.IsOccupant, false) AS IsOccupant, l.IsRenter AS Renter, l.Is3rdParty,
+    (COALESCE(c.OK2Email, false) AND COALESCE(c.Email1, '') <> '') AS GetsEmail
+  FROM Units u JOIN UnitAccounts a ON a.UnitID = u.UnitID AND a.IsCurrent AND NOT a.IsDeleted
+    JOIN LinkContactToUnitAccount l ON l.UnitAccountID = a.UnitAccountID AND NOT l.IsDeleted JOIN Contacts c ON c.ContactID = l.ContactID AND NOT c.IsDeleted
+    JOIN Clients cl ON cl.ClientID = u.ClientID LEFT JOIN Groups g ON g.GroupID = u.GroupID
+  WHERE NOT u.IsDeleted;
+
+-- "EXEC LoadAddressesForLabels_Owners <GroupID>" -> the owners of the group's homes.
+CREATE OR REPLACE FUNCTION LoadAddressesForLabels_Owners(GroupID integer) RETURNS SETOF shell_LabelRows
+LANGUAGE sql STABLE AS $$ SELECT * FROM shell_LabelRows r WHERE r.GroupID = $1 AND r.IsOwner ORDER BY r.LotNumber, r.DisplayName $$;
+
+-- "EXEC [LoadAddressesForLabels_OwnersOmitEmail] <GroupID>" -> the owners who get no e-mail.
+CREATE OR REPLACE FUNCTION LoadAddressesForLabels_OwnersOmitEmail(GroupID integer) RETURNS SETOF shell_LabelRows
+LANGUAGE sql STABLE AS $$ SELECT * FROM shell_LabelRows r WHERE r.GroupID = $1 AND r.IsOwner AND NOT r.GetsEmail ORDER BY r.LotNumber, r.DisplayName $$;
+
+-- "EXEC LoadAddressesForLabels_Occupants <GroupID>, <ShowResident>" -> the occupants (renters only unless residents are
+-- shown too).
+CREATE OR REPLACE FUNCTION LoadAddressesForLabels_Occupants(GroupID integer, ShowResident boolean) RETURNS SETOF shell_LabelRows
+LANGUAGE sql STABLE AS $$ SELECT * FROM shell_LabelRows r WHERE r.GroupID = $1 AND r.IsOccupant AND ($2 OR r.Renter OR NOT r.IsOwner) ORDER BY r.LotNumber, r.DisplayName $$;
+
+-- "EXEC [LoadAddressesForLabels_OccupantsOmitEmail] <GroupID>, <ShowResident>" -> those of them who get no e-mail.
+CREATE OR REPLACE FUNCTION LoadAddressesForLabels_OccupantsOmitEmail(GroupID integer, ShowResident boolean) RETURNS SETOF shell_LabelRows
+LANGUAGE sql STABLE AS $$ SELECT * FROM shell_LabelRows r WHERE r.GroupID = $1 AND r.IsOccupant AND ($2 OR r.Renter OR NOT r.IsOwner) AND NOT r.GetsEmail ORDER BY r.LotNumber, r.DisplayName $$;
+
+-- "EXEC [LoadAddressesForLabels_ThirdParty] <GroupID>" -> the accounts' third-party contacts.
+CREATE OR REPLACE FUNCTION LoadAddressesForLabels_ThirdParty(GroupID integer) RETURNS SETOF shell_LabelRows
+LANGUAGE sql STABLE AS $$ SELECT * FROM shell_LabelRows r WHERE r.GroupID = $1 AND r.Is3rdParty ORDER BY r.LotNumber, r.DisplayName $$;
+
+-- "EXEC [LoadAddressesForLabels_ThirdPartyOmitEmail] <GroupID>" -> those of them who get no e-mail.
+CREATE OR REPLACE FUNCTION LoadAddressesForLabels_ThirdPartyOmitEmail(GroupID integer) RETURNS SETOF shell_LabelRows
+LANGUAGE sql STABLE AS $$ SELECT * FROM shell_LabelRows r WHERE r.GroupID = $1 AND r.Is3rdParty AND NOT r.GetsEmail ORDER BY r.LotNumber, r.DisplayName $$;
+
+-- "EXEC LoadAddressesForLabels_ClientContacts <ClientID>, <ContactGroupID or 0>, <IncludeExpired>" -> the client's contacts.
+CREATE OR REPLACE FUNCTION LoadAddressesForLabels_ClientContacts(ClientID integer, ClientContactGroupID integer, IncludeExpired boolean)
+RETURNS TABLE (Name varchar, Title text, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar, UnitNumber varchar, Country varchar, ClientCode varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT cc.Name, ''::text, cc.Address1, cc.Address2, cc.City, cc.State, cc.ZipCode, cc.UnitNumber, cc.Country, c.ClientCode
+  FROM ClientContacts cc JOIN Clients c ON c.ClientID = cc.ClientID WHERE cc.ClientID = $1 AND NOT COALESCE(cc.IsDeleted, false) ORDER BY cc.Name
+$$;
+
+-- "EXEC [LoadAddressesForLabels_ClientContactsOmitEmail] ..." -> the same (a client contact's e-mail is not kept here).
+CREATE OR REPLACE FUNCTION LoadAddressesForLabels_ClientContactsOmitEmail(ClientID integer, ClientContactGroupID integer, IncludeExpired boolean)
+RETURNS TABLE (Name varchar, Title text, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar, UnitNumber varchar, Country varchar, ClientCode varchar)
+LANGUAGE sql STABLE AS $$ SELECT * FROM LoadAddressesForLabels_ClientContacts($1, $2, $3) $$;
+
+-- ===== E-mail alerts and letters to a part of the tree (frmDXMainTreeView) =====
+
+-- The homeowner contacts the recipient lists choose from: both addresses, the e-mail addresses, the role flags
+-- and where the account sits in the tree. RefType 0 / RefID: the contact.
+DROP VIEW IF EXISTS shell_RecipientRows CASCADE;
+CREATE VIEW shell_RecipientRows AS
+  SELECT 0 AS RefType, c.ContactID AS RefID, COALESCE(c.DisplayName, trim(COALESCE(c.FirstName, '') || ' ' || COALESCE(c.LastName, ''))) AS DisplayName,
+    c.FirstName, c.LastName, c.InCareOf, cl.ClientName, trim(COALESCE(e.FirstName, '') || ' ' || COALESCE(e.LastName, '')) AS Manager,
+    u.LotNumber, u.UnitNumber, u.Address1, u.Address2, u.City, u.State, u.ZipCode, u.Country,
+    u.Address1 AS UnitAddress1, u.Address2 AS UnitAddress2, u.City AS UnitCity, u.State AS UnitState, u.ZipCode AS UnitZipCode,
+    u.Country AS UnitCountry, u.UnitNumber AS UnitUnitNumber,
+    CASE WHEN c.SameAsUnit THEN u.Address1 ELSE c.Address1 END AS MailingAddress1, CASE WHEN c.SameAsUnit THEN u.Address2 ELSE c.Address2 END AS MailingAddress2,
+    CASE WHEN c.SameAsUnit THEN u.City ELSE c.City END AS MailingCity, CASE WHEN c.SameAsUnit THEN u.State ELSE c.State END AS MailingState,
+    concat_ws(';', NULLIF(c.Email1, ''), NULLIF(c.Email2, '')) AS Emails,
+    l.IsOwner, l.IsOccupant, l.IsRenter, l.Is3rdParty, a.IsCurrent, u.DistrictNumber, u.GroupID, u.ClientID, cl.DivisionID
+  FROM Units u JOIN UnitAccounts a ON a.UnitID = u.UnitID AND NOT a.IsDeleted
+    JOIN LinkContactToUnitAccount l ON l.UnitAccountID = a.UnitAccountID AND NOT l.IsDeleted JOIN Contacts c ON c.ContactID = l.ContactID AND NOT c.IsDeleted
+    JOIN Clients cl ON cl.ClientID = u.ClientID LEFT JOIN Employees e ON e.EmployeeID = cl.ManagerID
+  WHERE NOT u.IsDeleted;
+
+-- "EXEC LoadEmailAlertRecipients group, client, division, owners, allOwners, occupants, clientContacts, allClientContacts,
+-- contactGroupID, contactGroupName, vendors, expiredInsurance, expiringInsurance, expiringDays, achFilter, district, userID,
+-- thirdParty" -> the homeowner contacts of the narrowest part given (group, else client, else division, else all): owners
+-- (of current accounts, or of all with allOwners), occupants and third parties as asked, in the district when one is given.
+CREATE OR REPLACE FUNCTION LoadEmailAlertRecipients(GroupID integer, ClientID integer, DivisionID integer, Owners boolean, AllOwners boolean,
+  Occupants boolean, ClientContacts boolean, AllClientContacts boolean, ClientContactGroupID integer, ClientContactGroupName varchar, Vendors boolean,
+  ExpiredInsurance boolean, ExpiringInsurance boolean, ExpiringDays integer, ACHFilter integer, DistrictNumber varchar, UserID integer, ThirdParty boolean)
+RETURNS SETOF shell_RecipientRows
+LANGUAGE sql STABLE AS $$
+  SELECT r.* FROM shell_RecipientRows r
+  WHERE (CASE WHEN COALESCE($1, 0) > 0 THEN r.GroupID = $1 WHEN COALESCE($2, 0) > 0 THEN r.ClientID = $2 WHEN COALESCE($3, 0) > 0 THEN r.DivisionID = $3 ELSE true END)
+    AND (($4 AND r.IsOwner AND (r.IsCurrent OR $5)) OR ($6 AND r.IsOccupant AND r.IsCurrent) OR (COALESCE($18, false) AND r.Is3rdParty AND r.IsCurrent))
+    AND (COALESCE($16, '') = '' OR r.DistrictNumber = $16)
+  ORDER BY r.ClientName, r.LotNumber, r.DisplayName
+$$;
+
+-- "EXEC LoadEmailAlertRecipients2 ..." (the same arguments) -> the same recipients.
+CREATE OR REPLACE FUNCTION LoadEmailAlertRecipients2(GroupID integer, ClientID integer, DivisionID integer, Owners boolean, AllOwners boolean,
+  Occupants boolean, ClientContacts boolean, AllClientContacts boolean, ClientContactGroupID integer, ClientContactGroupName varchar, Vendors boolean,
+  ExpiredInsurance boolean, ExpiringInsurance boolean, ExpiringDays integer, ACHFilter integer, DistrictNumber varchar, UserID integer, ThirdParty boolean)
+RETURNS SETOF shell_RecipientRows
+LANGUAGE sql STABLE AS $$ SELECT * FROM LoadEmailAlertRecipients($1, $2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, $14, $15, $16, $17, $18) $$;
+
+-- "EXEC LoadSendLetterRecipients ..." (the same arguments) -> the recipients of a letter.
+CREATE OR REPLACE FUNCTION LoadSendLetterRecipients(GroupID integer, ClientID integer, DivisionID integer, Owners boolean, AllOwners boolean,
+  Occupants boolean, ClientContacts boolean, AllClientContacts boolean, ClientContactGroupID integer, ClientContactGroupName varchar, Vendors boolean,
+  ExpiredInsurance boolean, ExpiringInsurance boolean, ExpiringDays integer, ACHFilter integer, DistrictNumber varchar, UserID integer, ThirdParty boolean)
+RETURNS SETOF shell_RecipientRows
+LANGUAGE sql STABLE AS $$ SELECT * FROM LoadEmailAlertRecipients($1, $2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, $14, $15, $16, $17, $18) $$;

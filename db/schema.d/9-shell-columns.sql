@@ -10,13 +10,13 @@ ALTER TABLE Divisions ADD COLUMN IF NOT EXISTS MainModule integer NOT NULL DEFAU
 ALTER TABLE Divisions ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
 CREATE TABLE IF NOT EXISTS DivisionTypes (DivisionTypeID serial PRIMARY KEY);
-ALTER TABLE DivisionTypes ADD COLUMN IF NOT EXISTS DivisionTypeText varchar(100);
+ALTER TABLE DivisionTypes ADD COLUMN IF NOT EXISTS DivisionType varchar(100);
 
 ALTER TABLE Clients ADD COLUMN IF NOT EXISTS ClientType integer NOT NULL DEFAULT 0;
 ALTER TABLE Clients ADD COLUMN IF NOT EXISTS ParentType integer NOT NULL DEFAULT 0;
 ALTER TABLE Clients ADD COLUMN IF NOT EXISTS ParentID integer NOT NULL DEFAULT 0;
 ALTER TABLE Clients ADD COLUMN IF NOT EXISTS DivisionID integer NOT NULL DEFAULT 0;
-ALTER TABLE Clients ADD COLUMN IF NOT EXISTS ManagerID integer;
+ALTER TABLE Clients ADD COLUMN IF NOT EXISTS ManagerID integer NOT NULL DEFAULT 0;
 ALTER TABLE Clients ADD COLUMN IF NOT EXISTS EIN varchar(20);
 ALTER TABLE Clients ADD COLUMN IF NOT EXISTS StateTaxID varchar(20);
 ALTER TABLE Clients ADD COLUMN IF NOT EXISTS OfficialAddress1 varchar(100);
@@ -44,7 +44,7 @@ ALTER TABLE Groups ADD COLUMN IF NOT EXISTS GroupCode varchar(20);
 ALTER TABLE Groups ADD COLUMN IF NOT EXISTS GroupType integer NOT NULL DEFAULT 0;
 ALTER TABLE Groups ADD COLUMN IF NOT EXISTS UnitNamePlural varchar(50);
 ALTER TABLE Groups ADD COLUMN IF NOT EXISTS UnitNameSingular varchar(50);
-ALTER TABLE Groups ADD COLUMN IF NOT EXISTS UnitUniqueField integer NOT NULL DEFAULT 0;
+ALTER TABLE Groups ADD COLUMN IF NOT EXISTS UnitUniqueField varchar(50);
 ALTER TABLE Groups ADD COLUMN IF NOT EXISTS UnitUniqueName varchar(50);
 ALTER TABLE Groups ADD COLUMN IF NOT EXISTS CostCenterID integer;
 ALTER TABLE Groups ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
@@ -68,9 +68,9 @@ ALTER TABLE Contacts ADD COLUMN IF NOT EXISTS Address1 varchar(100);
 ALTER TABLE Contacts ADD COLUMN IF NOT EXISTS City varchar(50);
 ALTER TABLE Contacts ADD COLUMN IF NOT EXISTS State varchar(20);
 ALTER TABLE Contacts ADD COLUMN IF NOT EXISTS ZipCode varchar(20);
-ALTER TABLE LinkContactToUnitAccount ADD COLUMN IF NOT EXISTS IsOwner boolean NOT NULL DEFAULT true;
-ALTER TABLE LinkContactToUnitAccount ADD COLUMN IF NOT EXISTS IsOccupant boolean NOT NULL DEFAULT true;
-ALTER TABLE LinkContactToUnitAccount ADD COLUMN IF NOT EXISTS IsPrimary boolean NOT NULL DEFAULT true;
+ALTER TABLE LinkContactToUnitAccount ADD COLUMN IF NOT EXISTS IsOwner boolean NOT NULL DEFAULT false;
+ALTER TABLE LinkContactToUnitAccount ADD COLUMN IF NOT EXISTS IsOccupant boolean NOT NULL DEFAULT false;
+ALTER TABLE LinkContactToUnitAccount ADD COLUMN IF NOT EXISTS IsPrimary boolean NOT NULL DEFAULT false;
 
 CREATE TABLE IF NOT EXISTS CommonAreas (CommonAreaID serial PRIMARY KEY);
 ALTER TABLE CommonAreas ADD COLUMN IF NOT EXISTS ClientID integer;
@@ -92,7 +92,7 @@ CREATE TABLE IF NOT EXISTS Accounts (AccountID serial PRIMARY KEY);
 ALTER TABLE Accounts ADD COLUMN IF NOT EXISTS ClientID integer;
 ALTER TABLE Accounts ADD COLUMN IF NOT EXISTS AccountNumber varchar(30);
 ALTER TABLE Accounts ADD COLUMN IF NOT EXISTS AccountName varchar(100);
-ALTER TABLE Accounts ADD COLUMN IF NOT EXISTS AccountType integer NOT NULL DEFAULT 0;
+ALTER TABLE Accounts ADD COLUMN IF NOT EXISTS AccountTypeID integer;
 ALTER TABLE Accounts ADD COLUMN IF NOT EXISTS Description text;
 ALTER TABLE Accounts ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
@@ -167,3 +167,9 @@ CREATE TABLE IF NOT EXISTS FactSheetItemUserPreferences (FactSheetItemID integer
 ALTER TABLE FactSheetItemUserPreferences ADD COLUMN IF NOT EXISTS Show boolean;
 ALTER TABLE FactSheetItemUserPreferences ADD COLUMN IF NOT EXISTS ShowOnDashboard boolean;
 ALTER TABLE FactSheetItemUserPreferences ADD COLUMN IF NOT EXISTS ShowOnFactSheet boolean;
+
+CREATE TABLE IF NOT EXISTS AccountTypes (AccountTypeID serial PRIMARY KEY);
+ALTER TABLE AccountTypes ADD COLUMN IF NOT EXISTS AccountType varchar(50);
+
+-- Each client's map type (frmMappingTypes).
+ALTER TABLE Clients ADD COLUMN IF NOT EXISTS MapType integer NOT NULL DEFAULT 0;
