@@ -72,7 +72,7 @@ $$;
 
 -- Client.Save (PropertyMaxx): "EXEC GenerateAccountNumbers <ClientID>, 0, 0, 1, 0, 0, 23, <UserID>" gives
 -- each of the client's accounts without a number one: the client code (or ID), the unit number
--- and the account ID, joined by '-' when the client uses a delimiter.
+-- and the account ID, joined by '-' when the client uses a delimiter; the client is marked AccountNumbersRun.
 CREATE OR REPLACE FUNCTION GenerateAccountNumbers(p_ClientID integer, p_GroupID integer, p_UnitID integer, p_OnlyEmpty integer,
   p_Option1 integer, p_Option2 integer, p_MaxLength integer, p_UserID integer) RETURNS void
 LANGUAGE sql AS $$
@@ -81,7 +81,8 @@ LANGUAGE sql AS $$
       || lpad(ua.UnitAccountID::text, greatest(coalesce(c.AccountNumberMinLength, 0), 1), '0'), coalesce(nullif($7, 0), 30))
   FROM Clients c
   WHERE c.ClientID = ua.ClientID AND ua.ClientID = $1 AND ($2 = 0 OR ua.GroupID = $2) AND ($3 = 0 OR ua.UnitID = $3)
-    AND ($4 = 0 OR coalesce(ua.AccountNumber, '') = '')
+    AND ($4 = 0 OR coalesce(ua.AccountNumber, '') = '');
+  UPDATE Clients SET AccountNumbersRun = true WHERE ClientID = $1;
 $$;
 
 -- Client.LoadOwnerOccupiedPercent: the share (0-100) of the client's current owner accounts
@@ -202,13 +203,12 @@ BEGIN
   END IF;
 END $$;
 
--- An account with its client's module and AR basis, its alternate status name and its
--- transaction account extension (UnitAccount's constructor).
+-- An account with its client's module and AR basis and its alternate status name
+-- (UnitAccount's constructor).
 DROP VIEW IF EXISTS UnitAccountDetail CASCADE;
 CREATE VIEW UnitAccountDetail AS
   SELECT ua.*, c.MainModule, c.ARBasis,
-         (SELECT s.AlternateStatus FROM AlternateStatuses s WHERE s.AlternateStatusID = ua.AlternateStatusID) AS AlternateStatus,
-         0 AS TAcctExt
+         (SELECT s.AlternateStatus FROM AlternateStatuses s WHERE s.AlternateStatusID = ua.AlternateStatusID) AS AlternateStatus
   FROM UnitAccounts ua JOIN Clients c ON c.ClientID = ua.ClientID;
 
 -- CommonFunctions.LoadUnitAccount and the account screens: "EXEC LoadUnitAccount <UnitAccountID>".
@@ -334,8 +334,7 @@ $$;
 -- time, and since the start of the client's fiscal year): the row Account's constructor reads.
 DROP VIEW IF EXISTS AccountDetail CASCADE;
 CREATE VIEW AccountDetail AS
-  SELECT a.*, coalesce(a.BankID, 0) > 0 AS IsBankLink,
-         t.AccountType, coalesce(t.DebitPositive, false) AS DebitPositive,
+  SELECT a.*, t.AccountType, coalesce(t.DebitPositive, false) AS DebitPositive,
          (SELECT ac.CategoryName FROM AccountCategories ac WHERE ac.AcctCategoryID = a.AcctCategoryID) AS CategoryName,
          coalesce((SELECT sum(CASE WHEN g.Debit = coalesce(t.DebitPositive, true) THEN g.Amount ELSE -g.Amount END)
                    FROM GeneralLedger g WHERE g.AccountID = a.AccountID AND NOT coalesce(g.IsDeleted, false)), 0) AS Balance,
@@ -379,6 +378,7 @@ BEGIN
     INSERT INTO Accounts (ClientID, AccountNumber, AccountName, AccountTypeID, AcctCategoryID, DisplayOrder, ParentID, Description, BankID, BankAccountNumber, CheckNumberSeries, StartingCheckNumber, ACHAccount, ShowBankAddress, ShowLocation, ShowFractional, ShowAccountName, UseName, UseOther, OtherName, Inactive, Reserve, TransferToReserve, ACHCompanyIDString, OverrideDigitalSignature, ThresholdAmount)
     VALUES (p_ClientID, p_AccountNumber, p_AccountName, p_AccountTypeID, p_CategoryID, p_DisplayOrder, p_ParentID, p_Description, p_BankID, p_BankAccountNumber, p_CheckNumberSeries, p_StartingCheckNumber, p_ACHAccount, p_ShowBankAddress, p_ShowLocation, p_ShowFractional, p_ShowAccountName, p_UseName, p_UseOther, p_OtherName, p_Inactive, p_Reserve, p_TransferToReserve, p_ACHCompanyIDString, p_OverrideDigitalSignature, p_ThresholdAmount) RETURNING AccountID INTO NewID;
   END IF;
+  UPDATE Accounts SET IsBankLink = coalesce(p_BankID, 0) > 0 WHERE AccountID = NewID;
 END $$;
 
 -- Account.LoadBank and the bank screens: "EXEC LoadBank <BankID>".
@@ -583,11 +583,11 @@ CREATE OR REPLACE FUNCTION saveachdefinition(p_achdefinitionid integer, p_unitac
 LANGUAGE plpgsql AS $$
 BEGIN
   IF coalesce(p_achdefinitionid, 0) > 0 THEN
-    UPDATE ACHDefinitions SET UnitAccountID = p_unitaccountid, Name = p_name, ContactID = p_contactid, AccountType = p_accounttype, RoutingNumber = p_routingnumber, AccountNumber = p_accountnumber, BankName = p_bankname, IsActive = p_isactive WHERE ACHDefinitionID = p_achdefinitionid;
+    UPDATE ACHDefinitions SET UnitAccountID = p_unitaccountid, Name = p_name, ContactID = p_contactid, AccountType = p_accounttype, RoutingNumber = p_routingnumber, AccountNumber = p_accountnumber, BankName = p_bankname, IsActive = p_isactive WHERE ACHDefID = p_achdefinitionid;
     NewID := p_achdefinitionid;
   ELSE
     INSERT INTO ACHDefinitions (UnitAccountID, Name, ContactID, AccountType, RoutingNumber, AccountNumber, BankName, IsActive)
-    VALUES (p_unitaccountid, p_name, p_contactid, p_accounttype, p_routingnumber, p_accountnumber, p_bankname, p_isactive) RETURNING ACHDefinitionID INTO NewID;
+    VALUES (p_unitaccountid, p_name, p_contactid, p_accounttype, p_routingnumber, p_accountnumber, p_bankname, p_isactive) RETURNING ACHDefID INTO NewID;
   END IF;
 END $$;
 
@@ -596,11 +596,11 @@ CREATE OR REPLACE FUNCTION saveachpaymentplan(p_achpaymentplanid integer, p_unit
 LANGUAGE plpgsql AS $$
 BEGIN
   IF coalesce(p_achpaymentplanid, 0) > 0 THEN
-    UPDATE ACHPaymentPlans SET UnitAccountID = p_unitaccountid, ACHDefinitionID = p_achdefinitionid, Name = p_name, IsManual = p_ismanual, IsActive = p_isactive, StartDate = p_startdate, EndDate = p_enddate, ManualAmount = p_manualamount, Distribution = p_distribution, PaymentPlanType = p_paymentplantype WHERE ACHPaymentPlanID = p_achpaymentplanid;
+    UPDATE ACHPaymentPlans SET UnitAccountID = p_unitaccountid, ACHDefID = p_achdefinitionid, Name = p_name, IsManual = p_ismanual, IsActive = p_isactive, StartDate = p_startdate, EndDate = p_enddate, ManualAmount = p_manualamount, Distribution = p_distribution, PaymentPlanType = p_paymentplantype WHERE PaymentPlanID = p_achpaymentplanid;
     NewID := p_achpaymentplanid;
   ELSE
-    INSERT INTO ACHPaymentPlans (UnitAccountID, ACHDefinitionID, Name, IsManual, IsActive, StartDate, EndDate, ManualAmount, Distribution, PaymentPlanType)
-    VALUES (p_unitaccountid, p_achdefinitionid, p_name, p_ismanual, p_isactive, p_startdate, p_enddate, p_manualamount, p_distribution, p_paymentplantype) RETURNING ACHPaymentPlanID INTO NewID;
+    INSERT INTO ACHPaymentPlans (UnitAccountID, ACHDefID, Name, IsManual, IsActive, StartDate, EndDate, ManualAmount, Distribution, PaymentPlanType)
+    VALUES (p_unitaccountid, p_achdefinitionid, p_name, p_ismanual, p_isactive, p_startdate, p_enddate, p_manualamount, p_distribution, p_paymentplantype) RETURNING PaymentPlanID INTO NewID;
   END IF;
 END $$;
 

@@ -439,7 +439,7 @@ ALTER TABLE VendorNotes ADD COLUMN IF NOT EXISTS CreatedBy integer;
 ALTER TABLE VendorNotes ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
 -- Columns the other objects' saves write on tables of other groups.
-CREATE TABLE IF NOT EXISTS ACHDefinitions (ACHDefinitionID serial PRIMARY KEY);
+CREATE TABLE IF NOT EXISTS ACHDefinitions (ACHDefID serial PRIMARY KEY);
 ALTER TABLE ACHDefinitions ADD COLUMN IF NOT EXISTS UnitAccountID integer;
 ALTER TABLE ACHDefinitions ADD COLUMN IF NOT EXISTS Name varchar;
 ALTER TABLE ACHDefinitions ADD COLUMN IF NOT EXISTS ContactID integer;
@@ -450,9 +450,8 @@ ALTER TABLE ACHDefinitions ADD COLUMN IF NOT EXISTS BankName varchar;
 ALTER TABLE ACHDefinitions ADD COLUMN IF NOT EXISTS IsActive boolean;
 ALTER TABLE ACHDefinitions ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
-CREATE TABLE IF NOT EXISTS ACHPaymentPlans (ACHPaymentPlanID serial PRIMARY KEY);
+CREATE TABLE IF NOT EXISTS ACHPaymentPlans (PaymentPlanID serial PRIMARY KEY);
 ALTER TABLE ACHPaymentPlans ADD COLUMN IF NOT EXISTS UnitAccountID integer;
-ALTER TABLE ACHPaymentPlans ADD COLUMN IF NOT EXISTS ACHDefinitionID integer;
 ALTER TABLE ACHPaymentPlans ADD COLUMN IF NOT EXISTS Name varchar;
 ALTER TABLE ACHPaymentPlans ADD COLUMN IF NOT EXISTS IsManual boolean;
 ALTER TABLE ACHPaymentPlans ADD COLUMN IF NOT EXISTS IsActive boolean;
@@ -977,3 +976,16 @@ ALTER TABLE Violations ADD COLUMN IF NOT EXISTS AutoFines boolean;
 ALTER TABLE Violations ADD COLUMN IF NOT EXISTS AutoFineStartDate timestamp;
 ALTER TABLE Violations ADD COLUMN IF NOT EXISTS MonitoredReasonID integer;
 ALTER TABLE Violations ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+-- Clients.AccountNumbersRun is a bit the program reads as a Boolean (Client, the lockbox files) and
+-- GenerateAccountNumbers sets: held as boolean, false until the numbers are generated.
+DO $$
+BEGIN
+  IF (SELECT data_type FROM information_schema.columns WHERE table_schema = current_schema() AND table_name = 'clients' AND column_name = 'accountnumbersrun') <> 'boolean' THEN
+    DROP VIEW IF EXISTS ClientDetail CASCADE; -- db/procedures/objects.sql makes it again
+    ALTER TABLE Clients ALTER COLUMN AccountNumbersRun TYPE boolean USING lower(coalesce(AccountNumbersRun::text, '')) IN ('1', 'true', 'yes');
+  END IF;
+END $$;
+ALTER TABLE Clients ALTER COLUMN AccountNumbersRun SET DEFAULT false;
+UPDATE Clients SET AccountNumbersRun = false WHERE AccountNumbersRun IS NULL;
+ALTER TABLE Clients ALTER COLUMN AccountNumbersRun SET NOT NULL;

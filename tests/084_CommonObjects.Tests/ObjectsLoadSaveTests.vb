@@ -3,8 +3,9 @@ Imports Common_Objects
 Imports Xunit
 
 ' The objects of 084_CommonObjects saved and read back through their own loads, on the local
-' database that db/setup.sh fills (the sample book: client 1 'Willow Creek HOA', employee 1), as
-' the logged-in sample employee, behind the edition check as the program's jobs are.
+' database that db/setup.sh fills with the sample book, as the logged-in sample employee (1), behind
+' the edition check as the program's jobs are. Each test works in an association of its own, so the
+' sample book's association (client 1) stays as the other tests read it.
 Public Class ObjectsLoadSaveTests
     Implements IClassFixture(Of LocalDatabase)
 
@@ -21,6 +22,10 @@ Public Class ObjectsLoadSaveTests
         Dim id As Integer = 0, er As String = ""
         Assert.True(mData.SelectScalarInteger(sql, id, er), er)
         Return id
+    End Function
+
+    Private Function NewClient(name As String) As Integer
+        Return NewID("INSERT INTO Clients (ClientName) VALUES ('" & name & "') RETURNING ClientID")
     End Function
 
     <Fact>
@@ -49,9 +54,10 @@ Public Class ObjectsLoadSaveTests
     <Fact>
     Public Sub HomeAndAccount_SavedNew_LoadBackTogether_WithShortAddressAndOpenDateRange()
         Dim er As String = ""
-        Dim u As New Unit() With {.ClientID = 1, .UnitNumber = "7", .Address1 = "20 Willow Ln", .City = "Fairview", .State = "CO", .Zip = "80001"}
+        Dim clientID As Integer = NewClient("Aspen Ridge HOA")
+        Dim u As New Unit() With {.ClientID = clientID, .UnitNumber = "7", .Address1 = "20 Willow Ln", .City = "Fairview", .State = "CO", .Zip = "80001"}
         Assert.True(u.Save(er), er)
-        Dim ua As New UnitAccount() With {.ClientID = 1, .UnitID = u.UnitID, .AccountNumber = "WCH-0100", .StartDate = #3/1/2020#, .IsCurrent = True}
+        Dim ua As New UnitAccount() With {.ClientID = clientID, .UnitID = u.UnitID, .AccountNumber = "WCH-0100", .StartDate = #3/1/2020#, .IsCurrent = True}
         Assert.True(ua.Save(er), er)
 
         Dim back As UnitAccount = CommonFunctions.LoadUnitAccount(ua.ID)
@@ -64,13 +70,14 @@ Public Class ObjectsLoadSaveTests
     <Fact>
     Public Sub ClientContact_SavedWithABoardSeat_LoadsBackWithLoginAndMembership()
         Dim er As String = ""
-        Dim boardID As Integer = NewID("INSERT INTO ContactGroups (GroupName, ClientID) VALUES ('Board', 1) RETURNING GroupID")
-        Dim cc As New ClientContactXXX() With {.ClientID = 1, .Name = "Ann Reyes", .Company = "Reyes Realty", .Address1 = "3 Elm St",
+        Dim clientID As Integer = NewClient("Cedar Point HOA")
+        Dim boardID As Integer = NewID("INSERT INTO ContactGroups (GroupName, ClientID) VALUES ('Board', " & clientID & ") RETURNING GroupID")
+        Dim cc As New ClientContactXXX() With {.ClientID = clientID, .Name = "Ann Reyes", .Company = "Reyes Realty", .Address1 = "3 Elm St",
                                                .Username = "areyes", .Password = "S3cret!"}
         cc.MemberOf.Add(New CommonClasses.ClientContactMembership With {.ContactGroupID = boardID, .Title = "President", .StartDate = #1/5/2024#, .EndDate = #1/1/1900#})
         Assert.True(cc.Save(False, er), er)
 
-        Dim c As New Client(mData.ConnectionString, mData.URL, mData.ConnectionType, 1) With {.ClientID = 1}
+        Dim c As New Client(mData.ConnectionString, mData.URL, mData.ConnectionType, 1) With {.ClientID = clientID}
         c.ReloadContacts()
         Dim back As ClientContactXXX = c.Contacts.Cast(Of ClientContactXXX).Single(Function(x) x.ClientContactID = cc.ClientContactID)
         back.LoadMembership(er)
@@ -94,29 +101,31 @@ Public Class ObjectsLoadSaveTests
     <Fact>
     Public Sub GLAccountsAndPostingCode_PostingACharge_LoadsBackAndMovesTheBalances()
         Dim er As String = ""
-        Dim assetType As Integer = NewID("INSERT INTO AccountTypes (AccountType, DebitPositive) VALUES ('Asset', true) RETURNING AccountTypeID")
-        Dim incomeType As Integer = NewID("INSERT INTO AccountTypes (AccountType, DebitPositive) VALUES ('Income', false) RETURNING AccountTypeID")
-        Dim receivable As New Account(mData.ConnectionString, mData.URL, mData.ConnectionType) With {.ClientID = 1, .AccountNumber = "1200", .AccountName = "Dues Receivable", .AccountTypeID = assetType}
-        Dim income As New Account(mData.ConnectionString, mData.URL, mData.ConnectionType) With {.ClientID = 1, .AccountNumber = "4000", .AccountName = "Dues Income", .AccountTypeID = incomeType}
+        Dim clientID As Integer = NewClient("Dogwood Glen HOA")
+        Dim unitAccountID As Integer = NewID("INSERT INTO UnitAccounts (ClientID, AccountNumber) VALUES (" & clientID & ", 'DG-0001') RETURNING UnitAccountID")
+        Dim assetType As Integer = NewID("SELECT min(AccountTypeID) FROM AccountTypes WHERE AccountType = 'Asset'")
+        Dim incomeType As Integer = NewID("SELECT min(AccountTypeID) FROM AccountTypes WHERE AccountType = 'Income'")
+        Dim receivable As New Account(mData.ConnectionString, mData.URL, mData.ConnectionType) With {.ClientID = clientID, .AccountNumber = "1200", .AccountName = "Dues Receivable", .AccountTypeID = assetType}
+        Dim income As New Account(mData.ConnectionString, mData.URL, mData.ConnectionType) With {.ClientID = clientID, .AccountNumber = "4000", .AccountName = "Dues Income", .AccountTypeID = incomeType}
         Assert.True(receivable.Save(er), er)
         Assert.True(income.Save(er), er)
         Dim pcID As Integer = NewID("INSERT INTO PostingCodes (PostingCode, LineItemDescription, Type, ClientID, DebitGLAcctID, CreditGLAcctID, Precedence) VALUES ('DUES', 'Monthly dues', " &
-                                    CInt(PostingCodeTypes.Charge) & ", 1, " & receivable.AccountID & ", " & income.AccountID & ", 1) RETURNING PostingCodeID")
+                                    CInt(PostingCodeTypes.Charge) & ", " & clientID & ", " & receivable.AccountID & ", " & income.AccountID & ", 1) RETURNING PostingCodeID")
 
-        Dim c As New Client(mData.ConnectionString, mData.URL, mData.ConnectionType, 1) With {.ClientID = 1}
+        Dim c As New Client(mData.ConnectionString, mData.URL, mData.ConnectionType, 1) With {.ClientID = clientID}
         Dim pc As CaliberData.PostingCode = c.PostingCodes.Cast(Of CaliberData.PostingCode).Single(Function(p) p.ID = pcID)
         Assert.Equal("1200 - Dues Receivable", pc.DebitGLAcctName)
 
-        Dim art As New ARTransaction() With {.ClientID = 1, .UnitAccountID = 1, .TAcctID = 1, .PostingCodeID = pcID, .PostingDate = #7/1/2024#, .Amount = 125.5D, .Description = "July dues"}
+        Dim art As New ARTransaction() With {.ClientID = clientID, .UnitAccountID = unitAccountID, .TAcctID = 1, .PostingCodeID = pcID, .PostingDate = #7/1/2024#, .Amount = 125.5D, .Description = "July dues"}
         Assert.True(art.Post(er, mData), er)
 
         Dim ds As New DataSet
         Assert.True(mData.SelectFill("EXEC LoadARTransactionDetail " & art.ID, "CT", ds, er), er)
         Dim back As New ARTransaction(ds.Tables("CT").Rows(0))
-        Assert.Equal(New Object() {125.5D, "July dues", "DUES", 1}, New Object() {back.Amount, back.Description, back.PostingCodeName, back.UnitAccountID})
+        Assert.Equal(New Object() {125.5D, "July dues", "DUES", unitAccountID}, New Object() {back.Amount, back.Description, back.PostingCodeName, back.UnitAccountID})
 
         ' The chart of accounts shows each account by number and name, with the charge on both sides.
-        Assert.True(mData.SelectFill("EXEC LoadAllAccounts 1", "A", ds, er), er)
+        Assert.True(mData.SelectFill("EXEC LoadAllAccounts " & clientID, "A", ds, er), er)
         Dim accounts = ds.Tables("A").Rows.Cast(Of DataRow).Select(Function(r) New Account(r, mData.ConnectionString, mData.URL, mData.ConnectionType)).
             Where(Function(a) a.AccountID = receivable.AccountID OrElse a.AccountID = income.AccountID).OrderBy(Function(a) a.AccountNumber).ToList()
         Assert.Equal({"1200 - Dues Receivable|125.50", "4000 - Dues Income|125.50"}, accounts.Select(Function(a) a.ToString() & "|" & a.Balance.ToString("0.00", Globalization.CultureInfo.InvariantCulture)).ToArray())
