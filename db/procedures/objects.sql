@@ -1526,3 +1526,144 @@ BEGIN
     VALUES (p_itemtype, p_itemid, p_actiontype, p_actiondate, p_persontype, p_personid, p_notes, p_gltransactionid, p_lineitemid, p_newid);
   END IF;
 END $$;
+
+-- ===== Collection loads of the other objects =====
+
+-- ACHDefinition.LoadPaymentPlans: "EXEC LoadACHPaymentPlans <ACHDefinitionID>" -> the definition's plans.
+CREATE OR REPLACE FUNCTION LoadACHPaymentPlans(p_ACHDefinitionID integer) RETURNS TABLE (ACHPaymentPlanID integer, UnitAccountID integer,
+  ACHDefinitionID integer, Name varchar, IsManual boolean, IsActive boolean, StartDate timestamp, EndDate timestamp,
+  ManualAmount numeric, Distribution real, PaymentPlanType integer)
+LANGUAGE sql STABLE AS $$
+  SELECT p.PaymentPlanID, p.UnitAccountID, p.ACHDefID, p.Name::varchar, p.IsManual, p.IsActive, p.StartDate, p.EndDate, p.ManualAmount,
+         p.Distribution::real, p.PaymentPlanType
+  FROM ACHPaymentPlans p WHERE p.ACHDefID = $1 AND NOT p.IsDeleted ORDER BY p.PaymentPlanID
+$$;
+
+-- frmMatchOwner: "EXEC LoadAdvSearchData_Contacts <ClientID>, 1, <UserID>" -> the association's
+-- contacts with their accounts and homes, for the search grid.
+CREATE OR REPLACE FUNCTION LoadAdvSearchData_Contacts(p_ClientID integer, p_Mode integer, p_UserID integer) RETURNS TABLE (
+  ContactID integer, DisplayName varchar, UnitAccountID integer, AccountNumber varchar, UnitID integer, UnitNumber varchar,
+  Address1 varchar, City varchar, State varchar, ZipCode varchar, IsPrimary boolean, IsCurrent boolean, ClientID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT ct.ContactID, ct.DisplayName::varchar, ua.UnitAccountID, ua.AccountNumber::varchar, u.UnitID, u.UnitNumber::varchar,
+         u.Address1::varchar, u.City::varchar, u.State::varchar, u.ZipCode::varchar, l.IsPrimary, ua.IsCurrent, ua.ClientID
+  FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID JOIN UnitAccounts ua ON ua.UnitAccountID = l.UnitAccountID
+  LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  WHERE ua.ClientID = $1 AND NOT ua.IsDeleted AND NOT ct.IsDeleted ORDER BY ct.DisplayName
+$$;
+
+-- frmVendorCredits, frmInvoiceEntry: "LoadAllAssignedClients" (@UserID[, ClientID]) -> the clients the
+-- user may work in (every client not deleted; with a client ID, that one too), with IsRentalClient (the module).
+CREATE OR REPLACE FUNCTION LoadAllAssignedClients(p_UserID integer) RETURNS SETOF ClientDetail
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ClientDetail c WHERE NOT c.IsDeleted ORDER BY c.ClientName
+$$;
+CREATE OR REPLACE FUNCTION LoadAllAssignedClients(p_UserID integer, p_ClientID integer) RETURNS SETOF ClientDetail
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ClientDetail c WHERE NOT c.IsDeleted OR c.ClientID = $2 ORDER BY c.ClientName
+$$;
+
+-- frmResStatementOptions: "EXEC LoadAllClientEquityAccounts <ClientID>" -> the client's equity accounts.
+CREATE OR REPLACE FUNCTION LoadAllClientEquityAccounts(p_ClientID integer) RETURNS SETOF AccountDetail
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM AccountDetail a WHERE a.ClientID = $1 AND NOT a.IsDeleted AND a.AccountType ILIKE '%equity%' ORDER BY a.AccountNumber
+$$;
+
+-- frmGLReportOptions, RptUtil: "EXEC LoadAllReportingGLAccounts <ClientID>" -> the client's accounts, inactive ones too.
+CREATE OR REPLACE FUNCTION LoadAllReportingGLAccounts(p_ClientID integer) RETURNS SETOF AccountDetail
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM AccountDetail a WHERE a.ClientID = $1 AND NOT a.IsDeleted ORDER BY a.AccountNumber
+$$;
+
+-- frmAPDistReportOptions, APDistributionReclassReport: "EXEC LoadAPBankLinkedGLAccounts <ClientID>" ->
+-- the client's accounts linked to a bank.
+CREATE OR REPLACE FUNCTION LoadAPBankLinkedGLAccounts(p_ClientID integer) RETURNS SETOF AccountDetail
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM AccountDetail a WHERE a.ClientID = $1 AND NOT a.IsDeleted AND a.IsBankLink ORDER BY a.AccountNumber
+$$;
+
+-- CommonFunctions.GetBankAccounts: "LoadBankAccountsByBankID" (@in_BankID) -> the accounts kept at the bank.
+CREATE OR REPLACE FUNCTION LoadBankAccountsByBankID(p_BankID integer) RETURNS SETOF AccountDetail
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM AccountDetail a WHERE a.BankID = $1 AND NOT a.IsDeleted ORDER BY a.ClientID, a.AccountNumber
+$$;
+
+-- frmReportGLAccountAndDates, frmDepositEntry: "EXEC LoadBankGLAccounts <ClientID>" -> the client's bank
+-- accounts by display name, with the account its last payment went to.
+CREATE OR REPLACE FUNCTION LoadBankGLAccounts(p_ClientID integer) RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar,
+  AccountDisplayName text, LastPaymentGLAccountID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.AccountNumber::varchar, a.AccountName::varchar, a.AccountNumber || ' - ' || a.AccountName,
+         (SELECT g.AccountID FROM GeneralLedger g JOIN Accounts b ON b.AccountID = g.AccountID AND b.IsBankLink
+          WHERE g.ClientID = $1 AND g.Debit AND NOT g.IsDeleted ORDER BY g.PostingDate DESC, g.GLID DESC LIMIT 1)
+  FROM Accounts a WHERE a.ClientID = $1 AND a.IsBankLink AND NOT a.IsDeleted ORDER BY a.AccountNumber
+$$;
+
+-- frmAlternateStatuses, frmDXUnitAccountEntry: "EXEC LoadAlternateStatuses" -> the statuses in use.
+CREATE OR REPLACE FUNCTION LoadAlternateStatuses() RETURNS SETOF AlternateStatuses
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM AlternateStatuses s WHERE NOT s.IsDeleted ORDER BY s.AlternateStatus
+$$;
+
+-- ARTransaction.LoadPartiallyAppliedAmounts: "EXEC LoadAppliedPaymentsByChargeTransactionID <ARTransactionID>"
+-- -> what was applied to the charge.
+CREATE OR REPLACE FUNCTION LoadAppliedPaymentsByChargeTransactionID(p_ARTransactionID integer) RETURNS SETOF AppliedPayments
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM AppliedPayments ap WHERE ap.ARTransChargeID = $1 AND NOT ap.IsDeleted ORDER BY ap.PostingDate, ap.ID
+$$;
+
+-- frmSelectTypes, frmArchitecturalReportOptions: "LoadArchitecturalTypes" -> ID, ArchitecturalType.
+CREATE OR REPLACE FUNCTION LoadArchitecturalTypes() RETURNS SETOF ArchitecturalTypes
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ArchitecturalTypes t WHERE NOT t.IsDeleted ORDER BY t.ArchitecturalType
+$$;
+
+-- Unit.LoadBillingParameters: "EXEC LoadBillingParametersFromUnitID <UnitID>" -> the home's billing
+-- values (Parameter, ParameterID, ParameterValue): square footage, billing value, ownership shares.
+CREATE OR REPLACE FUNCTION LoadBillingParametersFromUnitID(p_UnitID integer) RETURNS TABLE (ParameterID integer, Parameter text, ParameterValue double precision)
+LANGUAGE sql STABLE AS $$
+  SELECT v.id, v.name, v.val FROM Units u,
+    LATERAL (VALUES (1, 'Billable Square Feet', u.BillableSQFT::float8), (2, 'Billing Value', u.BillingValue::float8),
+                    (3, 'Percent Ownership', u.PercentOwnership::float8), (4, 'Percent Other', u.PercentOther::float8)) AS v(id, name, val)
+  WHERE u.UnitID = $1
+$$;
+
+-- Client.LoadPaymentWorkflowDefinition, frmInvoiceEntry: "EXEC LoadBoardAdvancedOptions <ClientID>".
+CREATE OR REPLACE FUNCTION LoadBoardAdvancedOptions(p_ClientID integer) RETURNS SETOF BoardAdvancedOptions
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM BoardAdvancedOptions b WHERE b.ClientID = $1
+$$;
+
+-- Budget.LoadLines: "EXEC LoadBudgetLines <BudgetID>".
+CREATE OR REPLACE FUNCTION LoadBudgetLines(p_BudgetID integer) RETURNS SETOF BudgetLines
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM BudgetLines b WHERE b.BudgetID = $1 AND NOT b.IsDeleted ORDER BY b.BudgetLineID
+$$;
+
+-- Budget.LoadLines: "EXEC LoadBudgetItemsByBudgetID <BudgetID>" -> the monthly amounts of its lines.
+CREATE OR REPLACE FUNCTION LoadBudgetItemsByBudgetID(p_BudgetID integer) RETURNS SETOF BudgetItems
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM BudgetItems bi WHERE bi.BudgetID = $1 AND NOT bi.IsDeleted ORDER BY bi.BudgetLineID, bi.Month
+$$;
+
+-- frmReportOptionsBudgetSelect, frmMSIBProjection: "EXEC LoadBudgets <ClientID>" -> the client's budgets;
+-- the same call read as a scalar gives the client's fiscal year start month, so that comes first.
+CREATE OR REPLACE FUNCTION LoadBudgets(p_ClientID integer) RETURNS TABLE (FYStartMonth integer, BudgetID integer, Year integer, ClientID integer,
+  Name varchar, Note text, Approved boolean, Locked boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT c.FYStartMonth, b.BudgetID, b.Year, b.ClientID, b.Name::varchar, b.Note::text, b.Approved, b.Locked
+  FROM Budgets b JOIN Clients c ON c.ClientID = b.ClientID WHERE b.ClientID = $1 AND NOT b.IsDeleted ORDER BY b.Year DESC, b.Name
+$$;
+
+-- Bank.LoadBulkSettings, QRGenerator: "LoadBulkSettingByGroupName" (@GroupName).
+CREATE OR REPLACE FUNCTION LoadBulkSettingByGroupName(p_GroupName varchar) RETURNS SETOF BulkSettings
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM BulkSettings b WHERE b.GroupName = $1 AND NOT b.IsDeleted ORDER BY b.SettingName
+$$;
+
+-- Client.LoadRemitAddress: "EXEC LoadClientRemitAddress <ClientID>" -> the client's remit address
+-- (an address of RefType Client = 1).
+CREATE OR REPLACE FUNCTION LoadClientRemitAddress(p_ClientID integer) RETURNS SETOF Addresses
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Addresses a WHERE a.RefType = 1 AND a.RefID = $1 AND NOT a.IsDeleted ORDER BY a.AddressID DESC LIMIT 1
+$$;

@@ -724,3 +724,29 @@ CREATE TABLE IF NOT EXISTS iColligoTransactions (
   ARTransactionID integer,
   IsDeleted boolean NOT NULL DEFAULT false
 );
+
+-- The kinds of architectural request (LoadArchitecturalTypes).
+CREATE TABLE IF NOT EXISTS ArchitecturalTypes (
+  ID serial PRIMARY KEY,
+  ArchitecturalType varchar(100),
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+-- The board's approval threshold for invoices (BoardAdvancedOptions).
+CREATE TABLE IF NOT EXISTS BoardAdvancedOptions (
+  ID serial PRIMARY KEY,
+  ClientID integer NOT NULL,
+  Threshold numeric(19,4) NOT NULL DEFAULT 0,
+  AllAccounts boolean NOT NULL DEFAULT true,
+  SelectedAccounts text
+);
+
+-- The monthly amounts of a budget line (BudgetItem).
+CREATE TABLE IF NOT EXISTS BudgetItems (
+  BudgetItemID serial PRIMARY KEY,
+  BudgetID integer NOT NULL,
+  BudgetLineID integer NOT NULL,
+  Month integer NOT NULL,
+  Amount numeric(19,4) NOT NULL DEFAULT 0,
+  IsDeleted boolean NOT NULL DEFAULT false
+);

@@ -989,3 +989,4 @@ END $$;
 ALTER TABLE Clients ALTER COLUMN AccountNumbersRun SET DEFAULT false;
 UPDATE Clients SET AccountNumbersRun = false WHERE AccountNumbersRun IS NULL;
 ALTER TABLE Clients ALTER COLUMN AccountNumbersRun SET NOT NULL;
+ALTER TABLE AppliedPayments ADD COLUMN IF NOT EXISTS PartialCreditReversal boolean NOT NULL DEFAULT false;
