@@ -311,7 +311,7 @@ CREATE VIEW PostingCodeDetail AS
   SELECT pc.*,
          (SELECT a.AccountNumber || ' - ' || a.AccountName FROM Accounts a WHERE a.AccountID = pc.DebitGLAcctID) AS DebitGLAcctName,
          (SELECT a.AccountNumber || ' - ' || a.AccountName FROM Accounts a WHERE a.AccountID = pc.CreditGLAcctID) AS CreditGLAcctName,
-         (SELECT cc.Name FROM CostCenters cc WHERE cc.CostCenterID = pc.CostCenterID) AS CostCenterName
+         (SELECT cc.CostCenterName FROM CostCenters cc WHERE cc.CostCenterID = pc.CostCenterID) AS CostCenterName
   FROM PostingCodes pc;
 
 -- Client.LoadPostingCodes and the AR screens: "EXEC LoadPostingCodes <ClientID>" -> the client's codes
@@ -1667,3 +1667,271 @@ CREATE OR REPLACE FUNCTION LoadClientRemitAddress(p_ClientID integer) RETURNS SE
 LANGUAGE sql STABLE AS $$
   SELECT * FROM Addresses a WHERE a.RefType = 1 AND a.RefID = $1 AND NOT a.IsDeleted ORDER BY a.AddressID DESC LIMIT 1
 $$;
+
+-- Phone.Save: "SavePhone" (@NewID out) adds or changes a phone number of an object.
+CREATE OR REPLACE FUNCTION SavePhone(p_PhoneID integer, p_RefType integer, p_RefID integer, p_PhoneType integer, p_AreaCode varchar, p_Number varchar, p_Extension varchar, p_IsPrimary boolean, p_IsSecondary boolean, p_NameOption integer, p_EmployeeID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_PhoneID, 0) > 0 THEN
+    UPDATE Phones SET RefType = p_RefType, RefID = p_RefID, PhoneType = p_PhoneType, AreaCode = p_AreaCode, Number = p_Number, Extension = p_Extension, IsPrimary = p_IsPrimary, IsSecondary = p_IsSecondary, NameOption = p_NameOption WHERE PhoneID = p_PhoneID;
+    NewID := p_PhoneID;
+  ELSE
+    INSERT INTO Phones (RefType, RefID, PhoneType, AreaCode, Number, Extension, IsPrimary, IsSecondary, NameOption)
+    VALUES (p_RefType, p_RefID, p_PhoneType, p_AreaCode, p_Number, p_Extension, p_IsPrimary, p_IsSecondary, p_NameOption) RETURNING PhoneID INTO NewID;
+  END IF;
+END $$;
+
+-- EmailAddress.Save: "SaveEmail" (@NewID out) adds or changes an e-mail address of an object.
+CREATE OR REPLACE FUNCTION SaveEmail(p_EmailID integer, p_RefType integer, p_RefID integer, p_NameOption integer, p_Email varchar, p_EmailType integer, p_IsPrimary boolean, p_IsSecondary boolean, p_UseInMailMatrix boolean, p_EmployeeID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_EmailID, 0) > 0 THEN
+    UPDATE Emails SET RefType = p_RefType, RefID = p_RefID, NameOption = p_NameOption, Email = p_Email, EmailType = p_EmailType, IsPrimary = p_IsPrimary, IsSecondary = p_IsSecondary, UseInMailMatrix = p_UseInMailMatrix WHERE EmailID = p_EmailID;
+    NewID := p_EmailID;
+  ELSE
+    INSERT INTO Emails (RefType, RefID, NameOption, Email, EmailType, IsPrimary, IsSecondary, UseInMailMatrix)
+    VALUES (p_RefType, p_RefID, p_NameOption, p_Email, p_EmailType, p_IsPrimary, p_IsSecondary, p_UseInMailMatrix) RETURNING EmailID INTO NewID;
+  END IF;
+END $$;
+
+-- ClientContactXXX.LoadPhones, Contact: "EXEC LoadPhones <RefType>, <RefID>" -> the object's phones.
+CREATE OR REPLACE FUNCTION LoadPhones(p_RefType integer, p_RefID integer) RETURNS SETOF Phones
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Phones p WHERE p.RefType = $1 AND p.RefID = $2 AND NOT p.IsDeleted ORDER BY p.IsPrimary DESC, p.PhoneID
+$$;
+
+-- ClientContactXXX.LoadEmailAddresses, LeaseProfile: "EXEC LoadEmails <RefType>, <RefID>" -> the object's e-mail addresses.
+CREATE OR REPLACE FUNCTION LoadEmails(p_RefType integer, p_RefID integer) RETURNS SETOF Emails
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Emails e WHERE e.RefType = $1 AND e.RefID = $2 AND NOT e.IsDeleted ORDER BY e.IsPrimary DESC, e.EmailID
+$$;
+
+-- frmOutputLedgers, frmHomeownerActivityReportOpts: "EXEC LoadClientTransactionAccounts <ClientID>" -> the
+-- transaction accounts with the client's link (LinkIsDeleted, IsDefault) and how many entries use each.
+CREATE OR REPLACE FUNCTION LoadClientTransactionAccounts(p_ClientID integer) RETURNS TABLE (TAcctID integer, TAcctName varchar, Description text,
+  DefaultLinkToClient boolean, InterestBearing boolean, Interest numeric, ACHOutputAccount boolean, SecDeposit boolean, IsCorpAcctTA boolean,
+  IsDefault boolean, LinkIsDeleted boolean, TransCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT t.TAcctID, t.TAcctName::varchar, t.Description::text, t.DefaultLinkToClient, t.InterestBearing, t.Interest, t.ACHOutputAccount, t.SecDeposit,
+         t.IsCorpAcctTA, coalesce(l.IsDefault, false), l.IsDeleted,
+         (SELECT count(*)::integer FROM ARTransactions a WHERE a.ClientID = $1 AND a.TAcctID = t.TAcctID AND NOT a.IsDeleted)
+  FROM TransactionAccounts t JOIN LinkClientToTransactionAccount l ON l.TAcctID = t.TAcctID AND l.ClientID = $1
+  WHERE NOT t.IsDeleted ORDER BY t.TAcctName
+$$;
+
+-- frmTransactionAccounts and the settings: "LoadTransactionAccounts" -> every transaction account.
+CREATE OR REPLACE FUNCTION LoadTransactionAccounts() RETURNS SETOF TransactionAccounts
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM TransactionAccounts t WHERE NOT t.IsDeleted ORDER BY t.TAcctName
+$$;
+
+-- Client.LoadWebSettings: "EXEC LoadClientWebSetting <ClientID>" -> the web settings of each user type.
+CREATE OR REPLACE FUNCTION LoadClientWebSetting(p_ClientID integer) RETURNS SETOF ClientWebSettings
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ClientWebSettings w WHERE w.ClientID = $1 ORDER BY w.UserType
+$$;
+
+-- Group.LoadColorBitmasks: "EXEC LoadColorBitmasksForGroup <GroupID>" -> the group's homes (RefType Unit = 3)
+-- with their violation and maintenance color bits.
+CREATE OR REPLACE FUNCTION LoadColorBitmasksForGroup(p_GroupID integer) RETURNS TABLE (RefType integer, RefID integer, ViolationBitmask integer, MaintenanceBitmask integer)
+LANGUAGE sql STABLE AS $$
+  SELECT 3, u.UnitID, coalesce(u.ViolationBitmask, 0), coalesce(u.MaintenanceBitmask, 0) FROM Units u WHERE u.GroupID = $1 AND NOT u.IsDeleted
+$$;
+
+-- frmReclassExpense, frmVendorCredit: "EXEC LoadCostCenters <ClientID>" -> the client's cost centers.
+CREATE OR REPLACE FUNCTION LoadCostCenters(p_ClientID integer) RETURNS SETOF CostCenters
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM CostCenters c WHERE c.ClientID = $1 AND NOT c.IsDeleted ORDER BY c.CostCenterNumber, c.CostCenterName
+$$;
+
+-- CouponSetting.LoadLayoutItems: "EXEC LoadCouponLayoutItems <CouponSettingID>".
+CREATE OR REPLACE FUNCTION LoadCouponLayoutItems(p_CouponSettingID integer) RETURNS SETOF CouponLayoutItems
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM CouponLayoutItems c WHERE c.CouponSettingID = $1 AND NOT c.IsDeleted ORDER BY c.CouponLayoutID
+$$;
+
+-- frmCustomOutputs, Globals: "LoadCustomFileOutputs" (@OutputType) -> the custom file formats of the kind.
+CREATE OR REPLACE FUNCTION LoadCustomFileOutputs(p_OutputType integer) RETURNS SETOF CustomFileOutputs
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM CustomFileOutputs c WHERE c.OutputType = $1 AND NOT c.IsDeleted ORDER BY c.OutputName
+$$;
+
+-- ClientDelinquency, frmRentalUnitTransactionAccount: "EXEC LoadDelinquencyProcess <ProcessID>".
+CREATE OR REPLACE FUNCTION LoadDelinquencyProcess(p_ProcessID integer) RETURNS SETOF DelinquencyProcesses
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM DelinquencyProcesses p WHERE p.ProcessID = $1
+$$;
+
+-- DelinquencyProcess.LoadStages: "EXEC LoadDelinquencyStages <ProcessID>" -> the process's stages in order.
+CREATE OR REPLACE FUNCTION LoadDelinquencyStages(p_ProcessID integer) RETURNS SETOF DelinquencyStages
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM DelinquencyStages s WHERE s.ProcessID = $1 AND NOT s.IsDeleted ORDER BY s.DisplayOrder
+$$;
+
+-- DelinquencyProcess, DelinquencyProcessing: "EXEC LoadClientDelinquencyStages <ClientID>" -> the stages
+-- with the client's overrides (Excluded...).
+CREATE OR REPLACE FUNCTION LoadClientDelinquencyStages(p_ClientID integer) RETURNS TABLE (StageID integer, ProcessID integer, StageName varchar,
+  DisplayOrder integer, ClientID integer, OverrideID integer, Excluded boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT s.StageID, s.ProcessID, s.StageName::varchar, s.DisplayOrder, $1, o.OverrideID, coalesce(o.Excluded, false)
+  FROM DelinquencyStages s LEFT JOIN DelinquencyOverrides o ON o.StageID = s.StageID AND o.ClientID = $1 AND NOT o.IsDeleted
+  WHERE NOT s.IsDeleted ORDER BY s.ProcessID, s.DisplayOrder
+$$;
+
+-- DelinquencyProcess: "EXEC LoadDelinquencyStageFees <ProcessID>, <ClientID>" -> the fees of the process's
+-- stages with their fee type names.
+CREATE OR REPLACE FUNCTION LoadDelinquencyStageFees(p_ProcessID integer, p_ClientID integer) RETURNS TABLE (FeeID integer, StageID integer,
+  ProcessID integer, Description varchar, Amount numeric, Percentage boolean, PercentageAmount numeric, FeeTypeID integer, FeeTypeName varchar,
+  OptionalItem boolean, PostingCodeID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT f.FeeID, f.StageID, f.ProcessID, f.Description::varchar, f.Amount, f.Percentage, f.PercentageAmount, f.FeeTypeID,
+         (SELECT t.FeeTypeName::varchar FROM DelinquencyFeeTypes t WHERE t.FeeTypeID = f.FeeTypeID), f.OptionalItem, f.PostingCodeID
+  FROM DelinquencyStageFees f WHERE f.ProcessID = $1 AND NOT f.IsDeleted ORDER BY f.StageID, f.FeeID
+$$;
+
+-- DelinquencyProcess: "EXEC LoadDelinquencyStageFeesWithOverride <ProcessID>, <ClientID>" -> the fees with the
+-- client's overrides applied (Amount, Included), the fee's own amount as OriginalAmount.
+CREATE OR REPLACE FUNCTION LoadDelinquencyStageFeesWithOverride(p_ProcessID integer, p_ClientID integer) RETURNS TABLE (FeeID integer, StageID integer,
+  ProcessID integer, Description varchar, Amount numeric, Percentage boolean, PercentageAmount numeric, FeeTypeID integer, FeeTypeName varchar,
+  OptionalItem boolean, PostingCodeID integer, OriginalAmount numeric, Included boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT f.FeeID, f.StageID, f.ProcessID, f.Description::varchar, coalesce(o.Amount, f.Amount), f.Percentage, f.PercentageAmount, f.FeeTypeID,
+         (SELECT t.FeeTypeName::varchar FROM DelinquencyFeeTypes t WHERE t.FeeTypeID = f.FeeTypeID), f.OptionalItem, f.PostingCodeID,
+         f.Amount, coalesce(o.Included, true)
+  FROM DelinquencyStageFees f
+  LEFT JOIN DelinquencyStageFeeOverrides o ON o.FeeID = f.FeeID AND o.ClientID = $2 AND NOT o.IsDeleted
+  WHERE f.ProcessID = $1 AND NOT f.IsDeleted ORDER BY f.StageID, f.FeeID
+$$;
+
+-- Deposit.LoadItems: "EXEC LoadDepositItems <DepositID>".
+CREATE OR REPLACE FUNCTION LoadDepositItems(p_DepositID integer) RETURNS SETOF DepositItems
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM DepositItems d WHERE d.DepositID = $1 AND NOT d.IsDeleted ORDER BY d.DepositItemID
+$$;
+
+-- ucDXDocuments, LoadFunctionsData: "LoadDocuments" (@ItemType, @ItemID) -> the object's documents.
+CREATE OR REPLACE FUNCTION LoadDocuments(p_ItemType integer, p_ItemID integer) RETURNS SETOF Documents
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Documents d WHERE d.ItemType = $1 AND d.ItemID = $2 AND NOT d.IsDeleted ORDER BY d.DisplayOrder, d.DocumentID
+$$;
+
+-- UnitAccount.LoadEmergencyContacts: "EXEC LoadEmergencyContacts <UnitAccountID>".
+CREATE OR REPLACE FUNCTION LoadEmergencyContacts(p_UnitAccountID integer) RETURNS SETOF EmergencyContacts
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM EmergencyContacts e WHERE e.UnitAccountID = $1 AND NOT e.IsDeleted ORDER BY e.DisplayOrder, e.ECID
+$$;
+
+-- UnitAccount.LoadAccountExceptions, ucLateFeeExceptions: "EXEC LoadLateFeeExceptions2 <UnitAccountID>" ->
+-- the account's late fee exceptions (ID, ExceptionType, EndDate, Reason, Delinquency, Interest).
+CREATE OR REPLACE FUNCTION LoadLateFeeExceptions2(p_UnitAccountID integer) RETURNS TABLE (ID integer, ExceptionType integer, UnitAccountID integer,
+  StartDate timestamp, EndDate timestamp, Reason varchar, Delinquency boolean, Interest boolean, LateFee boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT e.ExceptionID, e.ExceptionType, e.UnitAccountID, e.StartDate, e.EndDate, e.Reason::varchar, e.Delinquency, e.Interest, e.LateFee
+  FROM LateFeeExceptions e WHERE e.UnitAccountID = $1 AND NOT e.IsDeleted ORDER BY e.EndDate DESC NULLS FIRST, e.ExceptionID
+$$;
+
+-- UnitAccount.LoadAccountExceptions: "EXEC LoadExceptionLinks <UnitAccountID>" -> the billing records each
+-- of the account's exceptions covers.
+CREATE OR REPLACE FUNCTION LoadExceptionLinks(p_UnitAccountID integer) RETURNS TABLE (ExceptionID integer, BillingRecordID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT l.ExceptionID, l.BillingRecordID FROM ExceptionBRLinks l JOIN LateFeeExceptions e ON e.ExceptionID = l.ExceptionID
+  WHERE e.UnitAccountID = $1 AND NOT e.IsDeleted
+$$;
+
+-- AccountException.Save: "SaveLateFeeException" (@NewID out) adds or changes a late fee exception.
+CREATE OR REPLACE FUNCTION SaveLateFeeException(p_ID integer, p_ExceptionType integer, p_UnitAccountID integer, p_EndDate timestamp, p_Reason varchar,
+  p_Delinquency boolean, p_Interest boolean, p_IsDeleted boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_ID, 0) > 0 THEN
+    UPDATE LateFeeExceptions SET ExceptionType = p_ExceptionType, UnitAccountID = p_UnitAccountID, EndDate = p_EndDate, Reason = p_Reason,
+           Delinquency = p_Delinquency, Interest = p_Interest, IsDeleted = coalesce(p_IsDeleted, false) WHERE ExceptionID = p_ID;
+    NewID := p_ID;
+  ELSE
+    INSERT INTO LateFeeExceptions (ExceptionType, UnitAccountID, StartDate, EndDate, Reason, Delinquency, Interest, CreatedBy, IsDeleted)
+    VALUES (p_ExceptionType, p_UnitAccountID, LOCALTIMESTAMP, p_EndDate, p_Reason, p_Delinquency, p_Interest, p_UserID, coalesce(p_IsDeleted, false))
+    RETURNING ExceptionID INTO NewID;
+  END IF;
+END $$;
+
+-- AccountException.Save: "ClearExceptionBRLink" (@ExceptionID) before its billing records are linked again.
+CREATE OR REPLACE FUNCTION ClearExceptionBRLink(p_ExceptionID integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM ExceptionBRLinks WHERE ExceptionID = $1
+$$;
+
+-- AccountException.Save: "SaveExceptionBRLink" (@ExceptionID, @BillingRecordID) links a billing record.
+CREATE OR REPLACE FUNCTION SaveExceptionBRLink(p_ExceptionID integer, p_BillingRecordID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO ExceptionBRLinks (ExceptionID, BillingRecordID) VALUES ($1, $2)
+$$;
+
+-- Violation.LoadFines: "EXEC LoadFines <ViolationID>".
+CREATE OR REPLACE FUNCTION LoadFines(p_ViolationID integer) RETURNS SETOF Fines
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Fines f WHERE f.ViolationID = $1 AND NOT f.IsDeleted ORDER BY f.FineDate, f.FineID
+$$;
+
+-- Violation.LoadHearings: "EXEC LoadHearings <ViolationID>".
+CREATE OR REPLACE FUNCTION LoadHearings(p_ViolationID integer) RETURNS SETOF Hearings
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Hearings h WHERE h.ViolationID = $1 AND NOT h.IsDeleted ORDER BY h.HearingDate, h.HearingID
+$$;
+
+-- Group.Reload: "EXEC LoadGroupFromGroupID <GroupID>".
+CREATE OR REPLACE FUNCTION LoadGroupFromGroupID(p_GroupID integer) RETURNS SETOF Groups
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Groups g WHERE g.GroupID = $1
+$$;
+
+-- The maintenance and violation report options: "LoadInspectors" -> the employees who inspect (EmployeeID, FullName).
+CREATE OR REPLACE FUNCTION LoadInspectors() RETURNS TABLE (EmployeeID integer, FullName text, FirstName varchar, LastName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT e.EmployeeID, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')), e.FirstName::varchar, e.LastName::varchar
+  FROM Employees e WHERE NOT e.IsDeleted ORDER BY e.LastName, e.FirstName
+$$;
+
+-- frmMaintenanceReportOptions: "EXEC LoadMaintenanceInspectors <UserID>" -> the inspectors (EmployeeID, FullName).
+CREATE OR REPLACE FUNCTION LoadMaintenanceInspectors(p_UserID integer) RETURNS TABLE (EmployeeID integer, FullName text)
+LANGUAGE sql STABLE AS $$
+  SELECT e.EmployeeID, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')) FROM Employees e WHERE NOT e.IsDeleted ORDER BY 2
+$$;
+
+-- frmMaintenanceReportOptions: "EXEC LoadMaintenanceCompanyEmployees" -> ID, Name of the company's employees.
+CREATE OR REPLACE FUNCTION LoadMaintenanceCompanyEmployees() RETURNS TABLE (ID integer, Name text)
+LANGUAGE sql STABLE AS $$
+  SELECT e.EmployeeID, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')) FROM Employees e WHERE NOT e.IsDeleted ORDER BY 2
+$$;
+
+-- Group.LoadProblems: "EXEC LoadMaintenanceProblems <RefID>, <RefType>" -> the object's maintenance problems
+-- (a group: those of the group).
+CREATE OR REPLACE FUNCTION LoadMaintenanceProblems(p_RefID integer, p_RefType integer) RETURNS SETOF MaintenanceProblems
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM MaintenanceProblems m WHERE NOT m.IsDeleted AND ((m.RefType = $2 AND m.RefID = $1) OR ($2 = 2 AND m.GroupID = $1))
+  ORDER BY m.ProblemDate DESC, m.ProblemID
+$$;
+
+-- The report options: "EXEC LoadMasterKBCategories <KBCatType>" -> CategoryName, KBCatID of the kind.
+CREATE OR REPLACE FUNCTION LoadMasterKBCategories(p_KBCatType integer) RETURNS SETOF KBCategories
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM KBCategories k WHERE k.KBCatType = $1 AND NOT coalesce(k.IsDeleted, false) ORDER BY k.CategoryName
+$$;
+
+-- The report options: "EXEC LoadMasterKBItems <KBCatID>" -> ItemName, KBItemID of the category.
+CREATE OR REPLACE FUNCTION LoadMasterKBItems(p_KBCatID integer) RETURNS SETOF KBItems
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM KBItems k WHERE k.KBCatID = $1 AND NOT coalesce(k.IsDeleted, false) ORDER BY k.ItemName
+$$;
+
+-- DelinquencyFee.Save: "SaveDelinquencyStageFee" (@NewID out) adds or changes a fee of a delinquency stage.
+CREATE OR REPLACE FUNCTION SaveDelinquencyStageFee(p_FeeID integer, p_StageID integer, p_ProcessID integer, p_Description varchar, p_Amount numeric, p_Percentage boolean, p_PercentageAmount numeric, p_FeeTypeID integer, p_OptionalItem boolean, p_IsDeleted boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_FeeID, 0) > 0 THEN
+    UPDATE DelinquencyStageFees SET StageID = p_StageID, ProcessID = p_ProcessID, Description = p_Description, Amount = p_Amount, Percentage = p_Percentage, PercentageAmount = p_PercentageAmount, FeeTypeID = p_FeeTypeID, OptionalItem = p_OptionalItem, IsDeleted = p_IsDeleted WHERE FeeID = p_FeeID;
+    NewID := p_FeeID;
+  ELSE
+    INSERT INTO DelinquencyStageFees (StageID, ProcessID, Description, Amount, Percentage, PercentageAmount, FeeTypeID, OptionalItem, IsDeleted)
+    VALUES (p_StageID, p_ProcessID, p_Description, p_Amount, p_Percentage, p_PercentageAmount, p_FeeTypeID, p_OptionalItem, p_IsDeleted) RETURNING FeeID INTO NewID;
+  END IF;
+END $$;

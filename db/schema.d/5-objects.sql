@@ -46,25 +46,21 @@ CREATE TABLE IF NOT EXISTS EmployeeAssignments (
 );
 
 -- The rows the other objects of 084_CommonObjects save (each table has the columns its Save sends, keyed as its Load reads it).
-CREATE TABLE IF NOT EXISTS Addresses (
-  AddressID serial PRIMARY KEY,
-  RefType integer,
-  RefID integer,
-  UnitNumber varchar,
-  Address1 varchar,
-  Address2 varchar,
-  City varchar,
-  State varchar,
-  ZipCode varchar,
-  Country varchar,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS Addresses (AddressID serial PRIMARY KEY);
+ALTER TABLE Addresses ADD COLUMN IF NOT EXISTS RefType integer;
+ALTER TABLE Addresses ADD COLUMN IF NOT EXISTS RefID integer;
+ALTER TABLE Addresses ADD COLUMN IF NOT EXISTS UnitNumber varchar;
+ALTER TABLE Addresses ADD COLUMN IF NOT EXISTS Address1 varchar;
+ALTER TABLE Addresses ADD COLUMN IF NOT EXISTS Address2 varchar;
+ALTER TABLE Addresses ADD COLUMN IF NOT EXISTS City varchar;
+ALTER TABLE Addresses ADD COLUMN IF NOT EXISTS State varchar;
+ALTER TABLE Addresses ADD COLUMN IF NOT EXISTS ZipCode varchar;
+ALTER TABLE Addresses ADD COLUMN IF NOT EXISTS Country varchar;
+ALTER TABLE Addresses ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
-CREATE TABLE IF NOT EXISTS AlternateStatuses (
-  AlternateStatusID serial PRIMARY KEY,
-  AlternateStatus varchar,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS AlternateStatuses (AlternateStatusID serial PRIMARY KEY);
+ALTER TABLE AlternateStatuses ADD COLUMN IF NOT EXISTS AlternateStatus varchar;
+ALTER TABLE AlternateStatuses ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
 CREATE TABLE IF NOT EXISTS AttributeCategories (
   CategoryID serial PRIMARY KEY,
@@ -75,14 +71,12 @@ CREATE TABLE IF NOT EXISTS AttributeCategories (
   IsDeleted boolean NOT NULL DEFAULT false
 );
 
-CREATE TABLE IF NOT EXISTS AttributeData (
-  ID serial PRIMARY KEY,
-  AttributeID integer,
-  ObjectType integer,
-  RefID integer,
-  AttributeData text,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS AttributeData (ID serial PRIMARY KEY);
+ALTER TABLE AttributeData ADD COLUMN IF NOT EXISTS AttributeID integer;
+ALTER TABLE AttributeData ADD COLUMN IF NOT EXISTS ObjectType integer;
+ALTER TABLE AttributeData ADD COLUMN IF NOT EXISTS RefID integer;
+ALTER TABLE AttributeData ADD COLUMN IF NOT EXISTS AttributeData text;
+ALTER TABLE AttributeData ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
 CREATE TABLE IF NOT EXISTS Attributes (
   AttributeID serial PRIMARY KEY,
@@ -102,14 +96,12 @@ CREATE TABLE IF NOT EXISTS BankStatements (
   IsDeleted boolean NOT NULL DEFAULT false
 );
 
-CREATE TABLE IF NOT EXISTS BudgetLines (
-  BudgetLineID serial PRIMARY KEY,
-  BudgetID integer,
-  AccountID integer,
-  CostCenterID integer,
-  Note text,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS BudgetLines (BudgetLineID serial PRIMARY KEY);
+ALTER TABLE BudgetLines ADD COLUMN IF NOT EXISTS BudgetID integer;
+ALTER TABLE BudgetLines ADD COLUMN IF NOT EXISTS AccountID integer;
+ALTER TABLE BudgetLines ADD COLUMN IF NOT EXISTS CostCenterID integer;
+ALTER TABLE BudgetLines ADD COLUMN IF NOT EXISTS Note text;
+ALTER TABLE BudgetLines ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
 CREATE TABLE IF NOT EXISTS Budgets (
   BudgetID serial PRIMARY KEY,
@@ -122,117 +114,97 @@ CREATE TABLE IF NOT EXISTS Budgets (
   IsDeleted boolean NOT NULL DEFAULT false
 );
 
-CREATE TABLE IF NOT EXISTS BulkSettings (
-  BulkSettingID serial PRIMARY KEY,
-  GroupName varchar,
-  SettingName varchar,
-  SettingValue varchar,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS BulkSettings (BulkSettingID serial PRIMARY KEY);
+ALTER TABLE BulkSettings ADD COLUMN IF NOT EXISTS GroupName varchar;
+ALTER TABLE BulkSettings ADD COLUMN IF NOT EXISTS SettingName varchar;
+ALTER TABLE BulkSettings ADD COLUMN IF NOT EXISTS SettingValue varchar;
+ALTER TABLE BulkSettings ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
-CREATE TABLE IF NOT EXISTS CDInvoiceItems (
-  ID serial PRIMARY KEY,
-  CDInvoiceID integer,
-  ClientID integer,
-  Amount numeric(19,4),
-  RefNumber varchar,
-  InvoiceNumber varchar,
-  PaymentID integer,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS CDInvoiceItems (ID serial PRIMARY KEY);
+ALTER TABLE CDInvoiceItems ADD COLUMN IF NOT EXISTS CDInvoiceID integer;
+ALTER TABLE CDInvoiceItems ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE CDInvoiceItems ADD COLUMN IF NOT EXISTS Amount numeric(19,4);
+ALTER TABLE CDInvoiceItems ADD COLUMN IF NOT EXISTS RefNumber varchar;
+ALTER TABLE CDInvoiceItems ADD COLUMN IF NOT EXISTS InvoiceNumber varchar;
+ALTER TABLE CDInvoiceItems ADD COLUMN IF NOT EXISTS PaymentID integer;
+ALTER TABLE CDInvoiceItems ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
-CREATE TABLE IF NOT EXISTS CDInvoices (
-  ID serial PRIMARY KEY,
-  PayeeID integer,
-  PayeeType integer,
-  GLTransactionID integer,
-  PaymentGLAccountID integer,
-  Amount numeric(19,4),
-  TransferDate timestamp,
-  Paid boolean,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS CDInvoices (ID serial PRIMARY KEY);
+ALTER TABLE CDInvoices ADD COLUMN IF NOT EXISTS PayeeID integer;
+ALTER TABLE CDInvoices ADD COLUMN IF NOT EXISTS PayeeType integer;
+ALTER TABLE CDInvoices ADD COLUMN IF NOT EXISTS GLTransactionID integer;
+ALTER TABLE CDInvoices ADD COLUMN IF NOT EXISTS PaymentGLAccountID integer;
+ALTER TABLE CDInvoices ADD COLUMN IF NOT EXISTS Amount numeric(19,4);
+ALTER TABLE CDInvoices ADD COLUMN IF NOT EXISTS TransferDate timestamp;
+ALTER TABLE CDInvoices ADD COLUMN IF NOT EXISTS Paid boolean;
+ALTER TABLE CDInvoices ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
-CREATE TABLE IF NOT EXISTS ClientCustomFieldData (
-  ID serial PRIMARY KEY,
-  RefID integer,
-  RefType integer,
-  CFID integer,
-  CFValue text,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS ClientCustomFieldData (ID serial PRIMARY KEY);
+ALTER TABLE ClientCustomFieldData ADD COLUMN IF NOT EXISTS RefID integer;
+ALTER TABLE ClientCustomFieldData ADD COLUMN IF NOT EXISTS RefType integer;
+ALTER TABLE ClientCustomFieldData ADD COLUMN IF NOT EXISTS CFID integer;
+ALTER TABLE ClientCustomFieldData ADD COLUMN IF NOT EXISTS CFValue text;
+ALTER TABLE ClientCustomFieldData ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
-CREATE TABLE IF NOT EXISTS ClientHeaderLogos (
-  LogoID serial PRIMARY KEY,
-  ClientID integer,
-  RefType integer,
-  Filename varchar,
-  ShowOnReports boolean,
-  ShowOnStatements boolean,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS ClientHeaderLogos (LogoID serial PRIMARY KEY);
+ALTER TABLE ClientHeaderLogos ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE ClientHeaderLogos ADD COLUMN IF NOT EXISTS RefType integer;
+ALTER TABLE ClientHeaderLogos ADD COLUMN IF NOT EXISTS Filename varchar;
+ALTER TABLE ClientHeaderLogos ADD COLUMN IF NOT EXISTS ShowOnReports boolean;
+ALTER TABLE ClientHeaderLogos ADD COLUMN IF NOT EXISTS ShowOnStatements boolean;
+ALTER TABLE ClientHeaderLogos ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
-CREATE TABLE IF NOT EXISTS ClientWebSettings (
-  CWSettingID serial PRIMARY KEY,
-  ClientID integer,
-  UserType integer,
-  AllowUpdateAcctInfo boolean,
-  DoNotAllowMailingAddr boolean,
-  Alerts boolean,
-  Accounting boolean,
-  ACH boolean,
-  Compliance boolean,
-  Maintenance boolean,
-  Architectural boolean,
-  Invoices boolean,
-  Documents boolean,
-  Communications boolean,
-  AllowMMEdit boolean,
-  NoFixedMMItems boolean,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS ClientWebSettings (CWSettingID serial PRIMARY KEY);
+ALTER TABLE ClientWebSettings ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE ClientWebSettings ADD COLUMN IF NOT EXISTS UserType integer;
+ALTER TABLE ClientWebSettings ADD COLUMN IF NOT EXISTS AllowUpdateAcctInfo boolean;
+ALTER TABLE ClientWebSettings ADD COLUMN IF NOT EXISTS DoNotAllowMailingAddr boolean;
+ALTER TABLE ClientWebSettings ADD COLUMN IF NOT EXISTS Alerts boolean;
+ALTER TABLE ClientWebSettings ADD COLUMN IF NOT EXISTS Accounting boolean;
+ALTER TABLE ClientWebSettings ADD COLUMN IF NOT EXISTS ACH boolean;
+ALTER TABLE ClientWebSettings ADD COLUMN IF NOT EXISTS Compliance boolean;
+ALTER TABLE ClientWebSettings ADD COLUMN IF NOT EXISTS Maintenance boolean;
+ALTER TABLE ClientWebSettings ADD COLUMN IF NOT EXISTS Architectural boolean;
+ALTER TABLE ClientWebSettings ADD COLUMN IF NOT EXISTS Invoices boolean;
+ALTER TABLE ClientWebSettings ADD COLUMN IF NOT EXISTS Documents boolean;
+ALTER TABLE ClientWebSettings ADD COLUMN IF NOT EXISTS Communications boolean;
+ALTER TABLE ClientWebSettings ADD COLUMN IF NOT EXISTS AllowMMEdit boolean;
+ALTER TABLE ClientWebSettings ADD COLUMN IF NOT EXISTS NoFixedMMItems boolean;
+ALTER TABLE ClientWebSettings ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
-CREATE TABLE IF NOT EXISTS CommonAreas (
-  CommonAreaID serial PRIMARY KEY,
-  ClientID integer,
-  GroupID integer,
-  Name varchar,
-  Description text,
-  HideFromOwners boolean,
-  HideFromClientContacts boolean,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS CommonAreas (CommonAreaID serial PRIMARY KEY);
+ALTER TABLE CommonAreas ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE CommonAreas ADD COLUMN IF NOT EXISTS GroupID integer;
+ALTER TABLE CommonAreas ADD COLUMN IF NOT EXISTS Name varchar;
+ALTER TABLE CommonAreas ADD COLUMN IF NOT EXISTS Description text;
+ALTER TABLE CommonAreas ADD COLUMN IF NOT EXISTS HideFromOwners boolean;
+ALTER TABLE CommonAreas ADD COLUMN IF NOT EXISTS HideFromClientContacts boolean;
+ALTER TABLE CommonAreas ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
-CREATE TABLE IF NOT EXISTS ContactAlternateAddresses (
-  AddressID serial PRIMARY KEY,
-  ContactID integer,
-  UnitNumber varchar,
-  Address1 varchar,
-  Address2 varchar,
-  City varchar,
-  State varchar,
-  ZipCode varchar,
-  Country varchar,
-  IsDefault boolean,
-  SameAsUnit boolean,
-  MonthDayStart varchar,
-  MonthDayEnd varchar,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS ContactAlternateAddresses (AddressID serial PRIMARY KEY);
+ALTER TABLE ContactAlternateAddresses ADD COLUMN IF NOT EXISTS ContactID integer;
+ALTER TABLE ContactAlternateAddresses ADD COLUMN IF NOT EXISTS UnitNumber varchar;
+ALTER TABLE ContactAlternateAddresses ADD COLUMN IF NOT EXISTS Address1 varchar;
+ALTER TABLE ContactAlternateAddresses ADD COLUMN IF NOT EXISTS Address2 varchar;
+ALTER TABLE ContactAlternateAddresses ADD COLUMN IF NOT EXISTS City varchar;
+ALTER TABLE ContactAlternateAddresses ADD COLUMN IF NOT EXISTS State varchar;
+ALTER TABLE ContactAlternateAddresses ADD COLUMN IF NOT EXISTS ZipCode varchar;
+ALTER TABLE ContactAlternateAddresses ADD COLUMN IF NOT EXISTS Country varchar;
+ALTER TABLE ContactAlternateAddresses ADD COLUMN IF NOT EXISTS IsDefault boolean;
+ALTER TABLE ContactAlternateAddresses ADD COLUMN IF NOT EXISTS SameAsUnit boolean;
+ALTER TABLE ContactAlternateAddresses ADD COLUMN IF NOT EXISTS MonthDayStart varchar;
+ALTER TABLE ContactAlternateAddresses ADD COLUMN IF NOT EXISTS MonthDayEnd varchar;
+ALTER TABLE ContactAlternateAddresses ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
-CREATE TABLE IF NOT EXISTS CouponSettings (
-  CouponSettingID serial PRIMARY KEY,
-  Name varchar,
-  IsDefault boolean,
-  Dimensions integer,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS CouponSettings (CouponSettingID serial PRIMARY KEY);
+ALTER TABLE CouponSettings ADD COLUMN IF NOT EXISTS Name varchar;
+ALTER TABLE CouponSettings ADD COLUMN IF NOT EXISTS IsDefault boolean;
+ALTER TABLE CouponSettings ADD COLUMN IF NOT EXISTS Dimensions integer;
+ALTER TABLE CouponSettings ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
-CREATE TABLE IF NOT EXISTS DelinquencyFeeTypes (
-  FeeTypeID serial PRIMARY KEY,
-  FeeTypeName varchar,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS DelinquencyFeeTypes (FeeTypeID serial PRIMARY KEY);
+ALTER TABLE DelinquencyFeeTypes ADD COLUMN IF NOT EXISTS FeeTypeName varchar;
+ALTER TABLE DelinquencyFeeTypes ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
 CREATE TABLE IF NOT EXISTS DelinquencyOverrides (
   OverrideID serial PRIMARY KEY,
@@ -274,85 +246,71 @@ CREATE TABLE IF NOT EXISTS DelinquencyOverrides (
   IsDeleted boolean NOT NULL DEFAULT false
 );
 
-CREATE TABLE IF NOT EXISTS DelinquencyProcessOverrides (
-  ID serial PRIMARY KEY,
-  ClientID integer,
-  DelinquencyProcessID integer,
-  DaysToStartProcess integer,
-  MinimumBalance numeric(19,4),
-  MaximumBalance numeric(19,4),
-  FeeCostCenterOption integer,
-  FeeCostCenterID integer,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS DelinquencyProcessOverrides (ID serial PRIMARY KEY);
+ALTER TABLE DelinquencyProcessOverrides ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE DelinquencyProcessOverrides ADD COLUMN IF NOT EXISTS DelinquencyProcessID integer;
+ALTER TABLE DelinquencyProcessOverrides ADD COLUMN IF NOT EXISTS DaysToStartProcess integer;
+ALTER TABLE DelinquencyProcessOverrides ADD COLUMN IF NOT EXISTS MinimumBalance numeric(19,4);
+ALTER TABLE DelinquencyProcessOverrides ADD COLUMN IF NOT EXISTS MaximumBalance numeric(19,4);
+ALTER TABLE DelinquencyProcessOverrides ADD COLUMN IF NOT EXISTS FeeCostCenterOption integer;
+ALTER TABLE DelinquencyProcessOverrides ADD COLUMN IF NOT EXISTS FeeCostCenterID integer;
+ALTER TABLE DelinquencyProcessOverrides ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
-CREATE TABLE IF NOT EXISTS DelinquencyProcesses (
-  ProcessID serial PRIMARY KEY,
-  ProcessName varchar,
-  ProcessType integer,
-  DaysToStartProcess integer,
-  MinimumBalance numeric(19,4),
-  MaximumBalance numeric(19,4),
-  GroupTransactions boolean,
-  SingleStepProcess boolean,
-  CombineFees boolean,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS DelinquencyProcesses (ProcessID serial PRIMARY KEY);
+ALTER TABLE DelinquencyProcesses ADD COLUMN IF NOT EXISTS ProcessName varchar;
+ALTER TABLE DelinquencyProcesses ADD COLUMN IF NOT EXISTS ProcessType integer;
+ALTER TABLE DelinquencyProcesses ADD COLUMN IF NOT EXISTS DaysToStartProcess integer;
+ALTER TABLE DelinquencyProcesses ADD COLUMN IF NOT EXISTS MinimumBalance numeric(19,4);
+ALTER TABLE DelinquencyProcesses ADD COLUMN IF NOT EXISTS MaximumBalance numeric(19,4);
+ALTER TABLE DelinquencyProcesses ADD COLUMN IF NOT EXISTS GroupTransactions boolean;
+ALTER TABLE DelinquencyProcesses ADD COLUMN IF NOT EXISTS SingleStepProcess boolean;
+ALTER TABLE DelinquencyProcesses ADD COLUMN IF NOT EXISTS CombineFees boolean;
+ALTER TABLE DelinquencyProcesses ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
-CREATE TABLE IF NOT EXISTS DepositSlipSettings (
-  ID serial PRIMARY KEY,
-  Name varchar,
-  IsDefault boolean,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS DepositSlipSettings (ID serial PRIMARY KEY);
+ALTER TABLE DepositSlipSettings ADD COLUMN IF NOT EXISTS Name varchar;
+ALTER TABLE DepositSlipSettings ADD COLUMN IF NOT EXISTS IsDefault boolean;
+ALTER TABLE DepositSlipSettings ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
-CREATE TABLE IF NOT EXISTS DirectoryOptOuts (
-  ID serial PRIMARY KEY,
-  RefType integer,
-  RefID integer,
-  ContactGroupID integer,
-  ColumnName varchar,
-  OptOutType integer,
-  OptOutEntirely boolean,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS DirectoryOptOuts (ID serial PRIMARY KEY);
+ALTER TABLE DirectoryOptOuts ADD COLUMN IF NOT EXISTS RefType integer;
+ALTER TABLE DirectoryOptOuts ADD COLUMN IF NOT EXISTS RefID integer;
+ALTER TABLE DirectoryOptOuts ADD COLUMN IF NOT EXISTS ContactGroupID integer;
+ALTER TABLE DirectoryOptOuts ADD COLUMN IF NOT EXISTS ColumnName varchar;
+ALTER TABLE DirectoryOptOuts ADD COLUMN IF NOT EXISTS OptOutType integer;
+ALTER TABLE DirectoryOptOuts ADD COLUMN IF NOT EXISTS OptOutEntirely boolean;
+ALTER TABLE DirectoryOptOuts ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
-CREATE TABLE IF NOT EXISTS EmailReports (
-  ReportID serial PRIMARY KEY,
-  ReportType integer,
-  HasSuccess boolean,
-  HasFailure boolean,
-  HTML text,
-  JsonSuccessful text,
-  JsonFailure text,
-  AlertID integer,
-  Subject text,
-  CampaignID text,
-  CampaignIdInHeader boolean,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS EmailReports (ReportID serial PRIMARY KEY);
+ALTER TABLE EmailReports ADD COLUMN IF NOT EXISTS ReportType integer;
+ALTER TABLE EmailReports ADD COLUMN IF NOT EXISTS HasSuccess boolean;
+ALTER TABLE EmailReports ADD COLUMN IF NOT EXISTS HasFailure boolean;
+ALTER TABLE EmailReports ADD COLUMN IF NOT EXISTS HTML text;
+ALTER TABLE EmailReports ADD COLUMN IF NOT EXISTS JsonSuccessful text;
+ALTER TABLE EmailReports ADD COLUMN IF NOT EXISTS JsonFailure text;
+ALTER TABLE EmailReports ADD COLUMN IF NOT EXISTS AlertID integer;
+ALTER TABLE EmailReports ADD COLUMN IF NOT EXISTS Subject text;
+ALTER TABLE EmailReports ADD COLUMN IF NOT EXISTS CampaignID text;
+ALTER TABLE EmailReports ADD COLUMN IF NOT EXISTS CampaignIdInHeader boolean;
+ALTER TABLE EmailReports ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
-CREATE TABLE IF NOT EXISTS EmergencyContacts (
-  ECID serial PRIMARY KEY,
-  UnitAccountID integer,
-  Name varchar,
-  PrimaryPhone varchar,
-  SecondaryPhone varchar,
-  Email varchar,
-  Relationship varchar,
-  DisplayOrder integer,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS EmergencyContacts (ECID serial PRIMARY KEY);
+ALTER TABLE EmergencyContacts ADD COLUMN IF NOT EXISTS UnitAccountID integer;
+ALTER TABLE EmergencyContacts ADD COLUMN IF NOT EXISTS Name varchar;
+ALTER TABLE EmergencyContacts ADD COLUMN IF NOT EXISTS PrimaryPhone varchar;
+ALTER TABLE EmergencyContacts ADD COLUMN IF NOT EXISTS SecondaryPhone varchar;
+ALTER TABLE EmergencyContacts ADD COLUMN IF NOT EXISTS Email varchar;
+ALTER TABLE EmergencyContacts ADD COLUMN IF NOT EXISTS Relationship varchar;
+ALTER TABLE EmergencyContacts ADD COLUMN IF NOT EXISTS DisplayOrder integer;
+ALTER TABLE EmergencyContacts ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
-CREATE TABLE IF NOT EXISTS FamilyMembers (
-  FamilyMemberID serial PRIMARY KEY,
-  ContactID integer,
-  Name varchar,
-  DOB timestamp,
-  DOBSet boolean,
-  Notes text,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS FamilyMembers (FamilyMemberID serial PRIMARY KEY);
+ALTER TABLE FamilyMembers ADD COLUMN IF NOT EXISTS ContactID integer;
+ALTER TABLE FamilyMembers ADD COLUMN IF NOT EXISTS Name varchar;
+ALTER TABLE FamilyMembers ADD COLUMN IF NOT EXISTS DOB timestamp;
+ALTER TABLE FamilyMembers ADD COLUMN IF NOT EXISTS DOBSet boolean;
+ALTER TABLE FamilyMembers ADD COLUMN IF NOT EXISTS Notes text;
+ALTER TABLE FamilyMembers ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
 CREATE TABLE IF NOT EXISTS FieldCodes (
   FieldCodeID serial PRIMARY KEY,
@@ -377,64 +335,54 @@ CREATE TABLE IF NOT EXISTS Fines (
   IsDeleted boolean NOT NULL DEFAULT false
 );
 
-CREATE TABLE IF NOT EXISTS GLDeposits (
-  GLDepositID serial PRIMARY KEY,
-  ClientID integer,
-  BatchID integer,
-  GLTransactionID integer,
-  DebitGLAccountID integer,
-  CreditGLAccountID integer,
-  Description text,
-  RefNumber varchar,
-  PostingDate timestamp,
-  CostCenterID integer,
-  Amount numeric(19,4),
-  AddToDepositSlip boolean,
-  Reversed boolean,
-  ReversalID integer,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS GLDeposits (GLDepositID serial PRIMARY KEY);
+ALTER TABLE GLDeposits ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE GLDeposits ADD COLUMN IF NOT EXISTS BatchID integer;
+ALTER TABLE GLDeposits ADD COLUMN IF NOT EXISTS GLTransactionID integer;
+ALTER TABLE GLDeposits ADD COLUMN IF NOT EXISTS DebitGLAccountID integer;
+ALTER TABLE GLDeposits ADD COLUMN IF NOT EXISTS CreditGLAccountID integer;
+ALTER TABLE GLDeposits ADD COLUMN IF NOT EXISTS Description text;
+ALTER TABLE GLDeposits ADD COLUMN IF NOT EXISTS RefNumber varchar;
+ALTER TABLE GLDeposits ADD COLUMN IF NOT EXISTS PostingDate timestamp;
+ALTER TABLE GLDeposits ADD COLUMN IF NOT EXISTS CostCenterID integer;
+ALTER TABLE GLDeposits ADD COLUMN IF NOT EXISTS Amount numeric(19,4);
+ALTER TABLE GLDeposits ADD COLUMN IF NOT EXISTS AddToDepositSlip boolean;
+ALTER TABLE GLDeposits ADD COLUMN IF NOT EXISTS Reversed boolean;
+ALTER TABLE GLDeposits ADD COLUMN IF NOT EXISTS ReversalID integer;
+ALTER TABLE GLDeposits ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
-CREATE TABLE IF NOT EXISTS Hearings (
-  HearingID serial PRIMARY KEY,
-  ClientID integer,
-  ViolationID integer,
-  HearingDate timestamp,
-  Location text,
-  Notes text,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS Hearings (HearingID serial PRIMARY KEY);
+ALTER TABLE Hearings ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE Hearings ADD COLUMN IF NOT EXISTS ViolationID integer;
+ALTER TABLE Hearings ADD COLUMN IF NOT EXISTS HearingDate timestamp;
+ALTER TABLE Hearings ADD COLUMN IF NOT EXISTS Location text;
+ALTER TABLE Hearings ADD COLUMN IF NOT EXISTS Notes text;
+ALTER TABLE Hearings ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
-CREATE TABLE IF NOT EXISTS Inspections (
-  InspectionID serial PRIMARY KEY,
-  InspectionDate timestamp,
-  GroupID integer,
-  InspectedBy integer,
-  Notes text,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS Inspections (InspectionID serial PRIMARY KEY);
+ALTER TABLE Inspections ADD COLUMN IF NOT EXISTS InspectionDate timestamp;
+ALTER TABLE Inspections ADD COLUMN IF NOT EXISTS GroupID integer;
+ALTER TABLE Inspections ADD COLUMN IF NOT EXISTS InspectedBy integer;
+ALTER TABLE Inspections ADD COLUMN IF NOT EXISTS Notes text;
+ALTER TABLE Inspections ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
-CREATE TABLE IF NOT EXISTS KBItemProcessOverrides (
-  ID serial PRIMARY KEY,
-  ClientID integer,
-  KBItemID integer,
-  StageID integer,
-  ActionType integer,
-  Action varchar,
-  InsertWhere integer,
-  TemplateID integer,
-  FollowUpDays integer,
-  FineAmount varchar,
-  AssessFine boolean,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS KBItemProcessOverrides (ID serial PRIMARY KEY);
+ALTER TABLE KBItemProcessOverrides ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE KBItemProcessOverrides ADD COLUMN IF NOT EXISTS KBItemID integer;
+ALTER TABLE KBItemProcessOverrides ADD COLUMN IF NOT EXISTS StageID integer;
+ALTER TABLE KBItemProcessOverrides ADD COLUMN IF NOT EXISTS ActionType integer;
+ALTER TABLE KBItemProcessOverrides ADD COLUMN IF NOT EXISTS Action varchar;
+ALTER TABLE KBItemProcessOverrides ADD COLUMN IF NOT EXISTS InsertWhere integer;
+ALTER TABLE KBItemProcessOverrides ADD COLUMN IF NOT EXISTS TemplateID integer;
+ALTER TABLE KBItemProcessOverrides ADD COLUMN IF NOT EXISTS FollowUpDays integer;
+ALTER TABLE KBItemProcessOverrides ADD COLUMN IF NOT EXISTS FineAmount varchar;
+ALTER TABLE KBItemProcessOverrides ADD COLUMN IF NOT EXISTS AssessFine boolean;
+ALTER TABLE KBItemProcessOverrides ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
-CREATE TABLE IF NOT EXISTS MaintenanceCategories (
-  CategoryID serial PRIMARY KEY,
-  Category varchar,
-  LineItemCode varchar,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS MaintenanceCategories (CategoryID serial PRIMARY KEY);
+ALTER TABLE MaintenanceCategories ADD COLUMN IF NOT EXISTS Category varchar;
+ALTER TABLE MaintenanceCategories ADD COLUMN IF NOT EXISTS LineItemCode varchar;
+ALTER TABLE MaintenanceCategories ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
 CREATE TABLE IF NOT EXISTS MaintenanceProblems (
   ProblemID serial PRIMARY KEY,
@@ -476,24 +424,20 @@ CREATE TABLE IF NOT EXISTS MaintenanceProblems (
   IsDeleted boolean NOT NULL DEFAULT false
 );
 
-CREATE TABLE IF NOT EXISTS Materials (
-  MaterialID serial PRIMARY KEY,
-  PartNumber varchar,
-  Description text,
-  Type integer,
-  UnitPrice numeric(19,4),
-  Note text,
-  Taxable boolean,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS Materials (MaterialID serial PRIMARY KEY);
+ALTER TABLE Materials ADD COLUMN IF NOT EXISTS PartNumber varchar;
+ALTER TABLE Materials ADD COLUMN IF NOT EXISTS Description text;
+ALTER TABLE Materials ADD COLUMN IF NOT EXISTS Type integer;
+ALTER TABLE Materials ADD COLUMN IF NOT EXISTS UnitPrice numeric(19,4);
+ALTER TABLE Materials ADD COLUMN IF NOT EXISTS Note text;
+ALTER TABLE Materials ADD COLUMN IF NOT EXISTS Taxable boolean;
+ALTER TABLE Materials ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
-CREATE TABLE IF NOT EXISTS MultiUnitOwners (
-  MUOID serial PRIMARY KEY,
-  ClientID integer,
-  Name varchar,
-  Description text,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS MultiUnitOwners (MUOID serial PRIMARY KEY);
+ALTER TABLE MultiUnitOwners ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE MultiUnitOwners ADD COLUMN IF NOT EXISTS Name varchar;
+ALTER TABLE MultiUnitOwners ADD COLUMN IF NOT EXISTS Description text;
+ALTER TABLE MultiUnitOwners ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
 CREATE TABLE IF NOT EXISTS Notes (
   NoteID serial PRIMARY KEY,
@@ -513,65 +457,55 @@ CREATE TABLE IF NOT EXISTS Notes (
   IsDeleted boolean NOT NULL DEFAULT false
 );
 
-CREATE TABLE IF NOT EXISTS NotificationProcesses (
-  ProcessID serial PRIMARY KEY,
-  ProcessName varchar,
-  ProcessType integer,
-  IsDefaultProcess boolean,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS NotificationProcesses (ProcessID serial PRIMARY KEY);
+ALTER TABLE NotificationProcesses ADD COLUMN IF NOT EXISTS ProcessName varchar;
+ALTER TABLE NotificationProcesses ADD COLUMN IF NOT EXISTS ProcessType integer;
+ALTER TABLE NotificationProcesses ADD COLUMN IF NOT EXISTS IsDefaultProcess boolean;
+ALTER TABLE NotificationProcesses ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
-CREATE TABLE IF NOT EXISTS NotificationStages (
-  StageID serial PRIMARY KEY,
-  ProcessID integer,
-  SendLetter boolean,
-  TemplateID integer,
-  AssessFine boolean,
-  FineAmount varchar,
-  FollowUpDays integer,
-  SendOnClose boolean,
-  DisplayOrder integer,
-  AllowUserOverride boolean,
-  AutoAssessFine boolean,
-  AutoAssessNum integer,
-  AutoAssessFreq integer,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS NotificationStages (StageID serial PRIMARY KEY);
+ALTER TABLE NotificationStages ADD COLUMN IF NOT EXISTS ProcessID integer;
+ALTER TABLE NotificationStages ADD COLUMN IF NOT EXISTS SendLetter boolean;
+ALTER TABLE NotificationStages ADD COLUMN IF NOT EXISTS TemplateID integer;
+ALTER TABLE NotificationStages ADD COLUMN IF NOT EXISTS AssessFine boolean;
+ALTER TABLE NotificationStages ADD COLUMN IF NOT EXISTS FineAmount varchar;
+ALTER TABLE NotificationStages ADD COLUMN IF NOT EXISTS FollowUpDays integer;
+ALTER TABLE NotificationStages ADD COLUMN IF NOT EXISTS SendOnClose boolean;
+ALTER TABLE NotificationStages ADD COLUMN IF NOT EXISTS DisplayOrder integer;
+ALTER TABLE NotificationStages ADD COLUMN IF NOT EXISTS AllowUserOverride boolean;
+ALTER TABLE NotificationStages ADD COLUMN IF NOT EXISTS AutoAssessFine boolean;
+ALTER TABLE NotificationStages ADD COLUMN IF NOT EXISTS AutoAssessNum integer;
+ALTER TABLE NotificationStages ADD COLUMN IF NOT EXISTS AutoAssessFreq integer;
+ALTER TABLE NotificationStages ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
-CREATE TABLE IF NOT EXISTS PassBadgeKeys (
-  PBKID serial PRIMARY KEY,
-  UnitAccountID integer,
-  Type integer,
-  IssuedDate timestamp,
-  Expires timestamp,
-  IssuedTo varchar,
-  SerialNumber varchar,
-  Note text,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS PassBadgeKeys (PBKID serial PRIMARY KEY);
+ALTER TABLE PassBadgeKeys ADD COLUMN IF NOT EXISTS UnitAccountID integer;
+ALTER TABLE PassBadgeKeys ADD COLUMN IF NOT EXISTS Type integer;
+ALTER TABLE PassBadgeKeys ADD COLUMN IF NOT EXISTS IssuedDate timestamp;
+ALTER TABLE PassBadgeKeys ADD COLUMN IF NOT EXISTS Expires timestamp;
+ALTER TABLE PassBadgeKeys ADD COLUMN IF NOT EXISTS IssuedTo varchar;
+ALTER TABLE PassBadgeKeys ADD COLUMN IF NOT EXISTS SerialNumber varchar;
+ALTER TABLE PassBadgeKeys ADD COLUMN IF NOT EXISTS Note text;
+ALTER TABLE PassBadgeKeys ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
-CREATE TABLE IF NOT EXISTS PicRecs (
-  PicRecID serial PRIMARY KEY,
-  PicRecType integer,
-  RefID integer,
-  RefType integer,
-  Filename varchar,
-  Caption text,
-  DisplayOrder integer,
-  Version timestamp,
-  Author varchar,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS PicRecs (PicRecID serial PRIMARY KEY);
+ALTER TABLE PicRecs ADD COLUMN IF NOT EXISTS PicRecType integer;
+ALTER TABLE PicRecs ADD COLUMN IF NOT EXISTS RefID integer;
+ALTER TABLE PicRecs ADD COLUMN IF NOT EXISTS RefType integer;
+ALTER TABLE PicRecs ADD COLUMN IF NOT EXISTS Filename varchar;
+ALTER TABLE PicRecs ADD COLUMN IF NOT EXISTS Caption text;
+ALTER TABLE PicRecs ADD COLUMN IF NOT EXISTS DisplayOrder integer;
+ALTER TABLE PicRecs ADD COLUMN IF NOT EXISTS Version timestamp;
+ALTER TABLE PicRecs ADD COLUMN IF NOT EXISTS Author varchar;
+ALTER TABLE PicRecs ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
-CREATE TABLE IF NOT EXISTS RentalMgmtFees (
-  RentalFeeID serial PRIMARY KEY,
-  FeeType integer,
-  Amount numeric(19,4),
-  MinimumAmount numeric(19,4),
-  UnitID integer,
-  SystemRentalFeeTypeID integer,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS RentalMgmtFees (RentalFeeID serial PRIMARY KEY);
+ALTER TABLE RentalMgmtFees ADD COLUMN IF NOT EXISTS FeeType integer;
+ALTER TABLE RentalMgmtFees ADD COLUMN IF NOT EXISTS Amount numeric(19,4);
+ALTER TABLE RentalMgmtFees ADD COLUMN IF NOT EXISTS MinimumAmount numeric(19,4);
+ALTER TABLE RentalMgmtFees ADD COLUMN IF NOT EXISTS UnitID integer;
+ALTER TABLE RentalMgmtFees ADD COLUMN IF NOT EXISTS SystemRentalFeeTypeID integer;
+ALTER TABLE RentalMgmtFees ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
 CREATE TABLE IF NOT EXISTS ScheduleItemParams (
   ID serial PRIMARY KEY,
@@ -595,11 +529,9 @@ CREATE TABLE IF NOT EXISTS ScheduleItems (
   IsDeleted boolean NOT NULL DEFAULT false
 );
 
-CREATE TABLE IF NOT EXISTS SystemRentalFeeTypes (
-  RentalFeeTypeID serial PRIMARY KEY,
-  RentalFeeType varchar,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS SystemRentalFeeTypes (RentalFeeTypeID serial PRIMARY KEY);
+ALTER TABLE SystemRentalFeeTypes ADD COLUMN IF NOT EXISTS RentalFeeType varchar;
+ALTER TABLE SystemRentalFeeTypes ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
 CREATE TABLE IF NOT EXISTS TemplateFieldCodes (
   ID serial PRIMARY KEY,
@@ -637,33 +569,29 @@ CREATE TABLE IF NOT EXISTS Templates (
   IsDeleted boolean NOT NULL DEFAULT false
 );
 
-CREATE TABLE IF NOT EXISTS TimeMaterialEntries (
-  TMID serial PRIMARY KEY,
-  ProblemID integer,
-  Type integer,
-  RefID integer,
-  PartNumber varchar,
-  Name varchar,
-  Description text,
-  Date timestamp,
-  Quantity numeric(19,4),
-  UnitCost numeric(19,4),
-  TotalCost numeric(19,4),
-  Invoiced boolean,
-  Location varchar,
-  CategoryID integer,
-  SalesTax boolean,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS TimeMaterialEntries (TMID serial PRIMARY KEY);
+ALTER TABLE TimeMaterialEntries ADD COLUMN IF NOT EXISTS ProblemID integer;
+ALTER TABLE TimeMaterialEntries ADD COLUMN IF NOT EXISTS Type integer;
+ALTER TABLE TimeMaterialEntries ADD COLUMN IF NOT EXISTS RefID integer;
+ALTER TABLE TimeMaterialEntries ADD COLUMN IF NOT EXISTS PartNumber varchar;
+ALTER TABLE TimeMaterialEntries ADD COLUMN IF NOT EXISTS Name varchar;
+ALTER TABLE TimeMaterialEntries ADD COLUMN IF NOT EXISTS Description text;
+ALTER TABLE TimeMaterialEntries ADD COLUMN IF NOT EXISTS Date timestamp;
+ALTER TABLE TimeMaterialEntries ADD COLUMN IF NOT EXISTS Quantity numeric(19,4);
+ALTER TABLE TimeMaterialEntries ADD COLUMN IF NOT EXISTS UnitCost numeric(19,4);
+ALTER TABLE TimeMaterialEntries ADD COLUMN IF NOT EXISTS TotalCost numeric(19,4);
+ALTER TABLE TimeMaterialEntries ADD COLUMN IF NOT EXISTS Invoiced boolean;
+ALTER TABLE TimeMaterialEntries ADD COLUMN IF NOT EXISTS Location varchar;
+ALTER TABLE TimeMaterialEntries ADD COLUMN IF NOT EXISTS CategoryID integer;
+ALTER TABLE TimeMaterialEntries ADD COLUMN IF NOT EXISTS SalesTax boolean;
+ALTER TABLE TimeMaterialEntries ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
-CREATE TABLE IF NOT EXISTS VersionChanges (
-  ChangeID serial PRIMARY KEY,
-  VersionID integer,
-  ChangeText text,
-  ChangeDate timestamp,
-  VCategoryID integer,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS VersionChanges (ChangeID serial PRIMARY KEY);
+ALTER TABLE VersionChanges ADD COLUMN IF NOT EXISTS VersionID integer;
+ALTER TABLE VersionChanges ADD COLUMN IF NOT EXISTS ChangeText text;
+ALTER TABLE VersionChanges ADD COLUMN IF NOT EXISTS ChangeDate timestamp;
+ALTER TABLE VersionChanges ADD COLUMN IF NOT EXISTS VCategoryID integer;
+ALTER TABLE VersionChanges ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
 CREATE TABLE IF NOT EXISTS ViolationMonitoredReasons (
   ReasonID serial PRIMARY KEY,
@@ -671,20 +599,18 @@ CREATE TABLE IF NOT EXISTS ViolationMonitoredReasons (
   IsDeleted boolean NOT NULL DEFAULT false
 );
 
-CREATE TABLE IF NOT EXISTS WorkFlowActions (
-  ActionID serial PRIMARY KEY,
-  ItemType integer,
-  ItemID integer,
-  ActionType integer,
-  ActionDate timestamp,
-  PersonType integer,
-  PersonID integer,
-  Notes text,
-  GLTransactionID integer,
-  LineItemID integer,
-  NewID integer,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS WorkFlowActions (ActionID serial PRIMARY KEY);
+ALTER TABLE WorkFlowActions ADD COLUMN IF NOT EXISTS ItemType integer;
+ALTER TABLE WorkFlowActions ADD COLUMN IF NOT EXISTS ItemID integer;
+ALTER TABLE WorkFlowActions ADD COLUMN IF NOT EXISTS ActionType integer;
+ALTER TABLE WorkFlowActions ADD COLUMN IF NOT EXISTS ActionDate timestamp;
+ALTER TABLE WorkFlowActions ADD COLUMN IF NOT EXISTS PersonType integer;
+ALTER TABLE WorkFlowActions ADD COLUMN IF NOT EXISTS PersonID integer;
+ALTER TABLE WorkFlowActions ADD COLUMN IF NOT EXISTS Notes text;
+ALTER TABLE WorkFlowActions ADD COLUMN IF NOT EXISTS GLTransactionID integer;
+ALTER TABLE WorkFlowActions ADD COLUMN IF NOT EXISTS LineItemID integer;
+ALTER TABLE WorkFlowActions ADD COLUMN IF NOT EXISTS NewID integer;
+ALTER TABLE WorkFlowActions ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
 CREATE TABLE IF NOT EXISTS iColligoMatters (
   ID serial PRIMARY KEY,
@@ -726,11 +652,9 @@ CREATE TABLE IF NOT EXISTS iColligoTransactions (
 );
 
 -- The kinds of architectural request (LoadArchitecturalTypes).
-CREATE TABLE IF NOT EXISTS ArchitecturalTypes (
-  ID serial PRIMARY KEY,
-  ArchitecturalType varchar(100),
-  IsDeleted boolean NOT NULL DEFAULT false
-);
+CREATE TABLE IF NOT EXISTS ArchitecturalTypes (ID serial PRIMARY KEY);
+ALTER TABLE ArchitecturalTypes ADD COLUMN IF NOT EXISTS ArchitecturalType varchar(100);
+ALTER TABLE ArchitecturalTypes ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
 -- The board's approval threshold for invoices (BoardAdvancedOptions).
 CREATE TABLE IF NOT EXISTS BoardAdvancedOptions (
@@ -750,3 +674,35 @@ CREATE TABLE IF NOT EXISTS BudgetItems (
   Amount numeric(19,4) NOT NULL DEFAULT 0,
   IsDeleted boolean NOT NULL DEFAULT false
 );
+
+-- E-mail addresses of contacts and other objects (EmailAddress: SaveEmail, LoadEmails).
+CREATE TABLE IF NOT EXISTS Emails (EmailID serial PRIMARY KEY);
+ALTER TABLE Emails ADD COLUMN IF NOT EXISTS RefType integer;
+ALTER TABLE Emails ADD COLUMN IF NOT EXISTS RefID integer;
+ALTER TABLE Emails ADD COLUMN IF NOT EXISTS NameOption integer;
+ALTER TABLE Emails ADD COLUMN IF NOT EXISTS Email varchar;
+ALTER TABLE Emails ADD COLUMN IF NOT EXISTS EmailType integer;
+ALTER TABLE Emails ADD COLUMN IF NOT EXISTS IsPrimary boolean;
+ALTER TABLE Emails ADD COLUMN IF NOT EXISTS IsSecondary boolean;
+ALTER TABLE Emails ADD COLUMN IF NOT EXISTS UseInMailMatrix boolean;
+ALTER TABLE Emails ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+-- The fees of delinquency stages (DelinquencyFee).
+CREATE TABLE IF NOT EXISTS DelinquencyStageFees (FeeID serial PRIMARY KEY);
+ALTER TABLE DelinquencyStageFees ADD COLUMN IF NOT EXISTS StageID integer;
+ALTER TABLE DelinquencyStageFees ADD COLUMN IF NOT EXISTS ProcessID integer;
+ALTER TABLE DelinquencyStageFees ADD COLUMN IF NOT EXISTS Description varchar;
+ALTER TABLE DelinquencyStageFees ADD COLUMN IF NOT EXISTS Amount numeric(19,4);
+ALTER TABLE DelinquencyStageFees ADD COLUMN IF NOT EXISTS Percentage boolean;
+ALTER TABLE DelinquencyStageFees ADD COLUMN IF NOT EXISTS PercentageAmount numeric(19,4);
+ALTER TABLE DelinquencyStageFees ADD COLUMN IF NOT EXISTS FeeTypeID integer;
+ALTER TABLE DelinquencyStageFees ADD COLUMN IF NOT EXISTS OptionalItem boolean;
+ALTER TABLE DelinquencyStageFees ADD COLUMN IF NOT EXISTS PostingCodeID integer;
+ALTER TABLE DelinquencyStageFees ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+-- The custom file formats (LoadCustomFileOutputs).
+CREATE TABLE IF NOT EXISTS CustomFileOutputs (CustomFileID serial PRIMARY KEY);
+ALTER TABLE CustomFileOutputs ADD COLUMN IF NOT EXISTS OutputName varchar(100);
+ALTER TABLE CustomFileOutputs ADD COLUMN IF NOT EXISTS OutputType integer;
+ALTER TABLE CustomFileOutputs ADD COLUMN IF NOT EXISTS VisibleToCustomer boolean NOT NULL DEFAULT false;
+ALTER TABLE CustomFileOutputs ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;

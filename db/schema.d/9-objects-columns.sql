@@ -329,7 +329,6 @@ ALTER TABLE PostingCodes ADD COLUMN IF NOT EXISTS PaymentGateway boolean;
 ALTER TABLE PostingCodes ADD COLUMN IF NOT EXISTS AvoidApTransactions boolean;
 ALTER TABLE PostingCodes ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 CREATE TABLE IF NOT EXISTS CostCenters (CostCenterID serial PRIMARY KEY);
-ALTER TABLE CostCenters ADD COLUMN IF NOT EXISTS Name varchar;
 ALTER TABLE CostCenters ADD COLUMN IF NOT EXISTS ClientID integer;
 ALTER TABLE CostCenters ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 CREATE TABLE IF NOT EXISTS Banks (BankID serial PRIMARY KEY);
@@ -990,3 +989,19 @@ ALTER TABLE Clients ALTER COLUMN AccountNumbersRun SET DEFAULT false;
 UPDATE Clients SET AccountNumbersRun = false WHERE AccountNumbersRun IS NULL;
 ALTER TABLE Clients ALTER COLUMN AccountNumbersRun SET NOT NULL;
 ALTER TABLE AppliedPayments ADD COLUMN IF NOT EXISTS PartialCreditReversal boolean NOT NULL DEFAULT false;
+
+-- The phones objects keep (Phone: SavePhone, LoadPhones).
+CREATE TABLE IF NOT EXISTS Phones (PhoneID serial PRIMARY KEY);
+ALTER TABLE Phones ADD COLUMN IF NOT EXISTS RefType integer;
+ALTER TABLE Phones ADD COLUMN IF NOT EXISTS RefID integer;
+ALTER TABLE Phones ADD COLUMN IF NOT EXISTS PhoneType integer;
+ALTER TABLE Phones ADD COLUMN IF NOT EXISTS AreaCode varchar;
+ALTER TABLE Phones ADD COLUMN IF NOT EXISTS Number varchar;
+ALTER TABLE Phones ADD COLUMN IF NOT EXISTS Extension varchar;
+ALTER TABLE Phones ADD COLUMN IF NOT EXISTS IsPrimary boolean;
+ALTER TABLE Phones ADD COLUMN IF NOT EXISTS IsSecondary boolean;
+ALTER TABLE Phones ADD COLUMN IF NOT EXISTS NameOption integer;
+ALTER TABLE Phones ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+ALTER TABLE LateFeeExceptions ADD COLUMN IF NOT EXISTS ExceptionType integer NOT NULL DEFAULT 0;
+CREATE TABLE IF NOT EXISTS ExceptionBRLinks (ExceptionID integer NOT NULL);
+ALTER TABLE ExceptionBRLinks ADD COLUMN IF NOT EXISTS BillingRecordID integer;
