@@ -706,3 +706,128 @@ ALTER TABLE CustomFileOutputs ADD COLUMN IF NOT EXISTS OutputName varchar(100);
 ALTER TABLE CustomFileOutputs ADD COLUMN IF NOT EXISTS OutputType integer;
 ALTER TABLE CustomFileOutputs ADD COLUMN IF NOT EXISTS VisibleToCustomer boolean NOT NULL DEFAULT false;
 ALTER TABLE CustomFileOutputs ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+CREATE TABLE IF NOT EXISTS CWContactGroupSettings (SettingID serial PRIMARY KEY);
+ALTER TABLE CWContactGroupSettings ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE CWContactGroupSettings ADD COLUMN IF NOT EXISTS GroupID integer;
+ALTER TABLE CWContactGroupSettings ADD COLUMN IF NOT EXISTS CCCompliance boolean;
+ALTER TABLE CWContactGroupSettings ADD COLUMN IF NOT EXISTS CCDelinquency boolean;
+ALTER TABLE CWContactGroupSettings ADD COLUMN IF NOT EXISTS CCArchitectural boolean;
+ALTER TABLE CWContactGroupSettings ADD COLUMN IF NOT EXISTS CCDocuments boolean;
+ALTER TABLE CWContactGroupSettings ADD COLUMN IF NOT EXISTS CCInvoices boolean;
+ALTER TABLE CWContactGroupSettings ADD COLUMN IF NOT EXISTS CCMaintenance boolean;
+ALTER TABLE CWContactGroupSettings ADD COLUMN IF NOT EXISTS CCNotifications boolean;
+ALTER TABLE CWContactGroupSettings ADD COLUMN IF NOT EXISTS CCServiceRequest boolean;
+ALTER TABLE CWContactGroupSettings ADD COLUMN IF NOT EXISTS CCProfile boolean;
+ALTER TABLE CWContactGroupSettings ADD COLUMN IF NOT EXISTS CCWebLinks boolean;
+ALTER TABLE CWContactGroupSettings ADD COLUMN IF NOT EXISTS ViewAllInvoices boolean;
+ALTER TABLE CWContactGroupSettings ADD COLUMN IF NOT EXISTS ViewInvoiceStatus integer;
+ALTER TABLE CWContactGroupSettings ADD COLUMN IF NOT EXISTS CurrentPastDays integer;
+ALTER TABLE CWContactGroupSettings ADD COLUMN IF NOT EXISTS PaidPastDays integer;
+ALTER TABLE CWContactGroupSettings ADD COLUMN IF NOT EXISTS RejectedPastDays integer;
+ALTER TABLE CWContactGroupSettings ADD COLUMN IF NOT EXISTS ProvideCheckImage boolean;
+ALTER TABLE CWContactGroupSettings ADD COLUMN IF NOT EXISTS ProvideStubImage boolean;
+ALTER TABLE CWContactGroupSettings ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+CREATE TABLE IF NOT EXISTS CaliberWebSettings (
+  SettingID serial PRIMARY KEY,
+  ClientID integer,
+  ClientContacts boolean,
+  Contacts boolean,
+  CCCompliance boolean,
+  CCDelinquency boolean,
+  CCArchitectural boolean,
+  CCDocuments boolean,
+  CCInvoices boolean,
+  CCMaintenance boolean,
+  CCNotifications boolean,
+  CCServiceRequest boolean,
+  CCProfile boolean,
+  CCWebLinks boolean,
+  CACHSetup boolean,
+  CACHNotice text,
+  ACHAllowDistribution boolean,
+  ACHAllowManualAmount boolean,
+  CAccounting boolean,
+  CCompliance boolean,
+  CArchitectural boolean,
+  CArchitecturalNotify boolean,
+  CDocuments boolean,
+  CMaintenance boolean,
+  CNotifications boolean,
+  CServiceRequest boolean,
+  CProfile boolean,
+  CProfileMailingAddress boolean,
+  CProfileDisplayName boolean,
+  CWebLinks boolean,
+  ShowFullScreen boolean,
+  AllowAddressCreateAccount boolean,
+  LaunchInNewWindow boolean,
+  ViewAllInvoices boolean,
+  ViewInvoiceStatus boolean,
+  CurrentPastDays integer,
+  PaidPastDays integer,
+  RejectedPastDays integer,
+  ProvideCheckImage boolean,
+  ProvideStubImage boolean,
+  SendEmail boolean,
+  EmailManager boolean,
+  EmailOther boolean,
+  Email text,
+  PaymentProviderID integer,
+  PaymentProviderOptions text,
+  UseUnitAddress boolean,
+  AlphaOrder boolean,
+  HideMailMatrix boolean,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+CREATE TABLE IF NOT EXISTS MobileSettings (SettingID serial PRIMARY KEY);
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS AllowPics boolean;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS NoPicDownload boolean;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS PicDownload boolean;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS PicDeviceType integer;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS PicType integer;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS PicDateLimit boolean;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS nudPic integer;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS PicDateRange integer;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS DeletePic boolean;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS AllowRecs boolean;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS NoRecDownload boolean;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS RecDownload boolean;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS RecDeviceType integer;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS RecType integer;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS RecDateLimit boolean;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS nudRec integer;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS RecDateRange integer;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS DeleteRec boolean;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS NoVDownload boolean;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS VDownload boolean;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS VDeviceType integer;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS VDateLimit boolean;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS nudV integer;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS VDateRange integer;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS NoMDownload boolean;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS MDownload boolean;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS MDeviceType integer;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS MDateLimit boolean;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS nudM integer;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS MDateRange integer;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS ForceLogin boolean;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS AllowOther boolean;
+ALTER TABLE MobileSettings ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+CREATE TABLE IF NOT EXISTS NonStandardACHSettings (ID serial PRIMARY KEY);
+ALTER TABLE NonStandardACHSettings ADD COLUMN IF NOT EXISTS BankID integer;
+ALTER TABLE NonStandardACHSettings ADD COLUMN IF NOT EXISTS RecordType integer;
+ALTER TABLE NonStandardACHSettings ADD COLUMN IF NOT EXISTS SettingTypeID integer;
+ALTER TABLE NonStandardACHSettings ADD COLUMN IF NOT EXISTS OverrideValue varchar;
+ALTER TABLE NonStandardACHSettings ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+CREATE TABLE IF NOT EXISTS Reports (ReportID serial PRIMARY KEY);
+ALTER TABLE Reports ADD COLUMN IF NOT EXISTS ReportDate timestamp;
+ALTER TABLE Reports ADD COLUMN IF NOT EXISTS ReportType integer;
+ALTER TABLE Reports ADD COLUMN IF NOT EXISTS RefID integer;
+ALTER TABLE Reports ADD COLUMN IF NOT EXISTS HTML varchar;
+ALTER TABLE Reports ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
