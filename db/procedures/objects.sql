@@ -2020,3 +2020,249 @@ BEGIN
   INSERT INTO Reports (ReportDate, ReportType, RefID, HTML)
   VALUES (p_reportdate, p_reporttype, p_refid, p_html) RETURNING ReportID INTO NewReportID;
 END $$;
+
+-- Notes: "EXEC LoadNotes <RefType>, <RefID>, <NoteType>" -> the object's notes of the type, newest first.
+CREATE OR REPLACE FUNCTION LoadNotes(p_RefType integer, p_RefID integer, p_NoteType integer) RETURNS SETOF Notes
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Notes n WHERE n.RefType = $1 AND n.RefID = $2 AND (coalesce($3, 0) = 0 OR n.Type = $3) AND NOT n.IsDeleted
+  ORDER BY n.NoteDate DESC, n.NoteID DESC
+$$;
+
+-- "EXEC UpdateNoteText <NoteID>, @Note" changes a note's text.
+CREATE OR REPLACE FUNCTION UpdateNoteText(p_NoteID integer, p_Note text) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Notes SET Note = $2 WHERE NoteID = $1
+$$;
+
+-- The notification setups: "EXEC LoadNotificationProcesses <ProcessType>" -> the processes of the type
+-- (with a ProcessOrder for their order).
+DROP VIEW IF EXISTS NotificationProcessDetail CASCADE;
+CREATE VIEW NotificationProcessDetail AS SELECT p.*, p.ProcessID AS ProcessOrder FROM NotificationProcesses p;
+CREATE OR REPLACE FUNCTION LoadNotificationProcesses(p_ProcessType integer) RETURNS SETOF NotificationProcessDetail
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM NotificationProcessDetail p WHERE p.ProcessType = $1 AND NOT p.IsDeleted ORDER BY p.ProcessName
+$$;
+
+-- The architectural report options: "EXEC LoadAllArchitecturalStages" -> ProcessID, ProcessName of the
+-- architectural processes (ProcessType 2) and their stages.
+CREATE OR REPLACE FUNCTION LoadAllArchitecturalStages() RETURNS TABLE (ProcessID integer, ProcessName varchar, StageID integer, DisplayOrder integer, TemplateID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT p.ProcessID, p.ProcessName::varchar, s.StageID, s.DisplayOrder, s.TemplateID
+  FROM NotificationProcesses p LEFT JOIN NotificationStages s ON s.ProcessID = p.ProcessID AND NOT s.IsDeleted
+  WHERE p.ProcessType = 2 AND NOT p.IsDeleted ORDER BY p.ProcessName, s.DisplayOrder
+$$;
+
+-- NotificationProcess.LoadStages: "EXEC LoadNotificationStages <ProcessID>" -> the stages with their template names.
+CREATE OR REPLACE FUNCTION LoadNotificationStages(p_ProcessID integer) RETURNS TABLE (StageID integer, ProcessID integer, SendLetter boolean,
+  TemplateID integer, AssessFine boolean, FineAmount text, AutoAssessFine boolean, AutoAssessNum integer, AutoAssessFreq integer,
+  FollowUpDays integer, SendOnClose boolean, DisplayOrder integer, TemplateName varchar, AllowUserOverride boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT s.StageID, s.ProcessID, s.SendLetter, s.TemplateID, s.AssessFine, s.FineAmount::text, s.AutoAssessFine, s.AutoAssessNum, s.AutoAssessFreq,
+         s.FollowUpDays, s.SendOnClose, s.DisplayOrder, (SELECT t.Name::varchar FROM Templates t WHERE t.TemplateID = s.TemplateID), s.AllowUserOverride
+  FROM NotificationStages s WHERE s.ProcessID = $1 AND NOT s.IsDeleted ORDER BY s.DisplayOrder
+$$;
+
+-- ACHPaymentPlan: "EXEC LoadPostingCodesForPaymentPlan <ACHPaymentPlanID>" -> the plan's posting codes.
+CREATE OR REPLACE FUNCTION LoadPostingCodesForPaymentPlan(p_PlanID integer) RETURNS TABLE (PostingCodeID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT l.PostingCodeID FROM PaymentPlanPostingCodes l WHERE l.ACHPaymentPlanID = $1
+$$;
+
+-- ACHPaymentPlan: "EXEC LoadTAcctsForPaymentPlan <ACHPaymentPlanID>" -> the plan's transaction accounts.
+CREATE OR REPLACE FUNCTION LoadTAcctsForPaymentPlan(p_PlanID integer) RETURNS TABLE (TAcctID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT l.TAcctID FROM PaymentPlanTAccts l WHERE l.ACHPaymentPlanID = $1
+$$;
+
+-- ACHPaymentPlan.Save: "EXEC DeletePCtoPPLinks <ACHPaymentPlanID>" before the plan's posting codes are written again.
+CREATE OR REPLACE FUNCTION DeletePCtoPPLinks(p_PlanID integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM PaymentPlanPostingCodes WHERE ACHPaymentPlanID = $1
+$$;
+
+-- ACHPaymentPlan.Save: "EXEC DeleteTAccttoPPLinks <ACHPaymentPlanID>".
+CREATE OR REPLACE FUNCTION DeleteTAccttoPPLinks(p_PlanID integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM PaymentPlanTAccts WHERE ACHPaymentPlanID = $1
+$$;
+
+-- ACHPaymentPlan.Save: "EXEC SavePCtoPPLink <ACHPaymentPlanID>, <PostingCodeID>".
+CREATE OR REPLACE FUNCTION SavePCtoPPLink(p_PlanID integer, p_PostingCodeID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO PaymentPlanPostingCodes (ACHPaymentPlanID, PostingCodeID) VALUES ($1, $2)
+$$;
+
+-- ACHPaymentPlan.Save: "EXEC SaveTAccttoPPLink <ACHPaymentPlanID>, <TAcctID>".
+CREATE OR REPLACE FUNCTION SaveTAccttoPPLink(p_PlanID integer, p_TAcctID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO PaymentPlanTAccts (ACHPaymentPlanID, TAcctID) VALUES ($1, $2)
+$$;
+
+-- ACHPaymentPlan.Delete: "EXEC DeleteACHPaymentPlan <ACHPaymentPlanID>, <UserID>".
+CREATE OR REPLACE FUNCTION DeleteACHPaymentPlan(p_PlanID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE ACHPaymentPlans SET IsDeleted = true WHERE PaymentPlanID = $1
+$$;
+
+-- MaintenanceProblem.LoadActions: "EXEC LoadProblemActions <ProblemID>".
+CREATE OR REPLACE FUNCTION LoadProblemActions(p_ProblemID integer) RETURNS SETOF ProblemActions
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ProblemActions a WHERE a.ProblemID = $1 AND NOT a.IsDeleted ORDER BY a.ActionDate, a.PActionID
+$$;
+
+-- MaintenanceProblem.LoadPictures: "EXEC LoadProblemPictures <ProblemID>" -> the pictures (PicRecType 0) of
+-- the problem (RefType AdHocProblem = 44).
+CREATE OR REPLACE FUNCTION LoadProblemPictures(p_ProblemID integer) RETURNS SETOF PicRecs
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM PicRecs p WHERE p.RefType = 44 AND p.RefID = $1 AND p.PicRecType = 0 AND NOT p.IsDeleted ORDER BY p.DisplayOrder, p.PicRecID
+$$;
+
+-- Violation.LoadPictures: "EXEC LoadViolationPictures <ViolationID>" (RefType Violation = 5, pictures).
+CREATE OR REPLACE FUNCTION LoadViolationPictures(p_ViolationID integer) RETURNS SETOF PicRecs
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM PicRecs p WHERE p.RefType = 5 AND p.RefID = $1 AND p.PicRecType = 0 AND NOT p.IsDeleted ORDER BY p.DisplayOrder, p.PicRecID
+$$;
+
+-- Violation and MaintenanceProblem: "EXEC LoadViolationVoiceRecordings <ID>" -> the recordings (PicRecType 1) made on it.
+CREATE OR REPLACE FUNCTION LoadViolationVoiceRecordings(p_RefID integer) RETURNS SETOF PicRecs
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM PicRecs p WHERE p.RefID = $1 AND p.RefType IN (5, 44) AND p.PicRecType = 1 AND NOT p.IsDeleted ORDER BY p.DisplayOrder, p.PicRecID
+$$;
+
+-- Violation.LoadActions: "EXEC LoadViolationActions <ViolationID>".
+CREATE OR REPLACE FUNCTION LoadViolationActions(p_ViolationID integer) RETURNS SETOF ViolationActions
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ViolationActions a WHERE a.ViolationID = $1 AND NOT a.IsDeleted ORDER BY a.ActionDate, a.VActionID
+$$;
+
+-- ReportBase, ReportViewer: "EXEC LoadReportByID <ReportID>" -> the stored report (HTML).
+CREATE OR REPLACE FUNCTION LoadReportByID(p_ReportID integer) RETURNS SETOF Reports
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Reports r WHERE r.ReportID = $1
+$$;
+
+-- ucRecipientsTreeView, the user forms: "LoadRoles" -> RoleID, RoleName of the roles in use.
+CREATE OR REPLACE FUNCTION LoadRoles() RETURNS SETOF Roles
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Roles r WHERE NOT r.IsDeleted ORDER BY r.RoleName
+$$;
+
+-- The scheduler forms: "EXEC LoadScheduleItemParams" -> every scheduled task's parameters.
+CREATE OR REPLACE FUNCTION LoadScheduleItemParams() RETURNS SETOF ScheduleItemParams
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ScheduleItemParams p WHERE NOT p.IsDeleted ORDER BY p.ParentID, p.ID
+$$;
+
+-- The scheduler: "LoadScheduleTaskItemParams" (@ItemID) -> the parameters of one scheduled task.
+CREATE OR REPLACE FUNCTION LoadScheduleTaskItemParams(p_ItemID integer) RETURNS SETOF ScheduleItemParams
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ScheduleItemParams p WHERE p.ParentID = $1 AND NOT p.IsDeleted ORDER BY p.ID
+$$;
+
+-- The scheduler: "LoadScheduleItems" -> the scheduled tasks.
+CREATE OR REPLACE FUNCTION LoadScheduleItems() RETURNS SETOF ScheduleItems
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ScheduleItems s WHERE NOT s.IsDeleted ORDER BY s.ItemName
+$$;
+
+-- ScheduleItem.Delete: "EXEC DeleteScheduleItem <ItemID>" removes the task and its parameters.
+CREATE OR REPLACE FUNCTION DeleteScheduleItem(p_ItemID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE ScheduleItemParams SET IsDeleted = true WHERE ParentID = $1;
+  UPDATE ScheduleItems SET IsDeleted = true WHERE ItemID = $1;
+$$;
+
+-- Settings readers: "LoadSettings" (@SettingName) -> SettingValue rows of the name.
+CREATE OR REPLACE FUNCTION LoadSettings(p_SettingName varchar) RETURNS SETOF Settings
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Settings s WHERE s.SettingName = $1 ORDER BY s.SettingID
+$$;
+
+-- The settings writers: "SaveSetting" (@SettingName, @SettingValue) adds or replaces the value.
+CREATE OR REPLACE FUNCTION SaveSetting(p_SettingName varchar, p_SettingValue text) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Settings s SET SettingValue = $2 WHERE s.SettingName = $1;
+  INSERT INTO Settings (SettingName, SettingValue) SELECT $1, $2 WHERE NOT EXISTS (SELECT 1 FROM Settings s WHERE s.SettingName = $1);
+$$;
+
+-- Template.LoadAssignments: "EXEC LoadTemplateAssignments <TemplateID>" -> ItemType, ItemID, AssignState.
+CREATE OR REPLACE FUNCTION LoadTemplateAssignments(p_TemplateID integer) RETURNS SETOF TemplateAssignments
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM TemplateAssignments t WHERE t.TemplateID = $1 ORDER BY t.ItemType, t.ItemID
+$$;
+
+-- Template.Save: "EXEC ClearTemplateAssignments <TemplateID>" before they are written again.
+CREATE OR REPLACE FUNCTION ClearTemplateAssignments(p_TemplateID integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM TemplateAssignments WHERE TemplateID = $1
+$$;
+
+-- Template.Save: "EXEC SaveTemplateAssignment <TemplateID>, <ItemType>, <ItemID>, <AssignState>".
+CREATE OR REPLACE FUNCTION SaveTemplateAssignment(p_TemplateID integer, p_ItemType integer, p_ItemID integer, p_AssignState integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO TemplateAssignments (TemplateID, ItemType, ItemID, AssignState) VALUES ($1, $2, $3, $4)
+$$;
+
+-- Template: "EXEC LoadTemplateFieldCodes <TemplateID>".
+CREATE OR REPLACE FUNCTION LoadTemplateFieldCodes(p_TemplateID integer) RETURNS SETOF TemplateFieldCodes
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM TemplateFieldCodes t WHERE t.TemplateID = $1 AND NOT t.IsDeleted ORDER BY t.ItemOrder, t.ID
+$$;
+
+-- Template.Save: "EXEC DeleteFieldCodesForTemplateID <TemplateID>".
+CREATE OR REPLACE FUNCTION DeleteFieldCodesForTemplateID(p_TemplateID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE TemplateFieldCodes SET IsDeleted = true WHERE TemplateID = $1
+$$;
+
+-- CaliberVersion.LoadChanges: "EXEC LoadVersionChanges <VersionID>".
+CREATE OR REPLACE FUNCTION LoadVersionChanges(p_VersionID integer) RETURNS SETOF VersionChanges
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM VersionChanges v WHERE v.VersionID = $1 AND NOT v.IsDeleted ORDER BY v.ChangeDate, v.ChangeID
+$$;
+
+-- MobileSettings: "EXEC LoadMobileSettings <ClientID>" -> the client's latest mobile settings.
+CREATE OR REPLACE FUNCTION LoadMobileSettings(p_ClientID integer) RETURNS SETOF MobileSettings
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM MobileSettings m WHERE m.ClientID = $1 ORDER BY m.SettingID DESC LIMIT 1
+$$;
+
+-- CaliberWebSettings: "LoadCaliberWebSetting" (@ClientID) -> the client's web settings.
+CREATE OR REPLACE FUNCTION LoadCaliberWebSetting(p_ClientID integer) RETURNS SETOF CaliberWebSettings
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM CaliberWebSettings c WHERE c.ClientID = $1 AND NOT c.IsDeleted ORDER BY c.SettingID DESC LIMIT 1
+$$;
+
+-- ClientClosingSettings (AutoFines, LoadFunctionsData): "LoadClientClosings" -> each client's closing dates
+-- (the last AR, AP and GL closings) and the settings the closings check.
+CREATE OR REPLACE FUNCTION LoadClientClosings() RETURNS TABLE (ClientID integer, ARClosingDate timestamp, APClosingDate timestamp, GLClosingDate timestamp,
+  CostCenters boolean, ForceBudgetedGL integer, AppliedPaymentSortType integer, RunAutoApplicationThroughToday boolean, UsesCostCenters boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID,
+         (SELECT max(cc.ClosingDate) FROM ClientClosings cc WHERE cc.ClientID = c.ClientID AND cc.ClosingType = 0 AND NOT cc.IsDeleted),
+         (SELECT max(cc.ClosingDate) FROM ClientClosings cc WHERE cc.ClientID = c.ClientID AND cc.ClosingType = 1 AND NOT cc.IsDeleted),
+         (SELECT max(cc.ClosingDate) FROM ClientClosings cc WHERE cc.ClientID = c.ClientID AND cc.ClosingType = 2 AND NOT cc.IsDeleted),
+         c.CostCenters, c.ForceBudgetedGL, c.AppliedPaymentSortType, c.RunAutoApplicationThroughToday,
+         EXISTS (SELECT 1 FROM CostCenters x WHERE x.ClientID = c.ClientID AND NOT x.IsDeleted)
+  FROM Clients c WHERE NOT c.IsDeleted ORDER BY c.ClientID
+$$;
+
+-- Client.LoadPaymentWorkflowDefinition: "EXEC LoadPaymentWorkflowDefinition <ClientID>, <InvoiceID>" -> the
+-- client's invoice workflow.
+CREATE OR REPLACE FUNCTION LoadPaymentWorkflowDefinition(p_ClientID integer, p_InvoiceID integer) RETURNS SETOF PaymentWorkflowDefinitions
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM PaymentWorkflowDefinitions w WHERE w.ClientID = $1 ORDER BY w.WorkflowID DESC LIMIT 1
+$$;
+
+-- PaymentWorkflowDefinition.Save: "SavePaymentWorkflowDefinition" (@NewID out) adds or changes a client's invoice workflow.
+CREATE OR REPLACE FUNCTION SavePaymentWorkflowDefinition(p_WorkflowID integer, p_ClientID integer, p_Received boolean, p_Validated boolean, p_OnHold boolean, p_PostedToGL boolean, p_AutoPostToGL boolean, p_APApproved boolean, p_MgrApproved boolean, p_BoardApproved boolean, p_AllowBoardApprovedOverride boolean, p_ReadyToPay boolean, p_Rejected boolean, p_ValidatedComp boolean, p_PostedToGLComp boolean, p_APApprovedComp boolean, p_MgrApprovedComp boolean, p_BoardApprovedComp boolean, p_ReadyToPayComp boolean, p_APApprovedNum integer, p_MgrApprovedNum integer, p_BoardApprovedNum integer, p_AutoCheck boolean, p_RefundsToReadyToPay boolean, p_APAutomationEnableOverrideMS boolean, p_APAutomationEnablePostToGL boolean, p_APAutomationPostToGLDate integer, p_APAutomationEnableAPApproval boolean, p_APAutomationAPApprovalDate integer, p_APAutomationEnableManagerApproval boolean, p_APAutomationManagerApprovalDate integer, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_WorkflowID, 0) > 0 THEN
+    UPDATE PaymentWorkflowDefinitions SET ClientID = p_ClientID, Received = p_Received, Validated = p_Validated, OnHold = p_OnHold, PostedToGL = p_PostedToGL, AutoPostToGL = p_AutoPostToGL, APApproved = p_APApproved, MgrApproved = p_MgrApproved, BoardApproved = p_BoardApproved, AllowBoardApprovedOverride = p_AllowBoardApprovedOverride, ReadyToPay = p_ReadyToPay, Rejected = p_Rejected, ValidatedComp = p_ValidatedComp, PostedToGLComp = p_PostedToGLComp, APApprovedComp = p_APApprovedComp, MgrApprovedComp = p_MgrApprovedComp, BoardApprovedComp = p_BoardApprovedComp, ReadyToPayComp = p_ReadyToPayComp, APApprovedNum = p_APApprovedNum, MgrApprovedNum = p_MgrApprovedNum, BoardApprovedNum = p_BoardApprovedNum, AutoCheck = p_AutoCheck, RefundsToReadyToPay = p_RefundsToReadyToPay, APAutomationEnableOverrideMS = p_APAutomationEnableOverrideMS, APAutomationEnablePostToGL = p_APAutomationEnablePostToGL, APAutomationPostToGLDate = p_APAutomationPostToGLDate, APAutomationEnableAPApproval = p_APAutomationEnableAPApproval, APAutomationAPApprovalDate = p_APAutomationAPApprovalDate, APAutomationEnableManagerApproval = p_APAutomationEnableManagerApproval, APAutomationManagerApprovalDate = p_APAutomationManagerApprovalDate WHERE WorkflowID = p_WorkflowID;
+    NewID := p_WorkflowID;
+  ELSE
+    INSERT INTO PaymentWorkflowDefinitions (ClientID, Received, Validated, OnHold, PostedToGL, AutoPostToGL, APApproved, MgrApproved, BoardApproved, AllowBoardApprovedOverride, ReadyToPay, Rejected, ValidatedComp, PostedToGLComp, APApprovedComp, MgrApprovedComp, BoardApprovedComp, ReadyToPayComp, APApprovedNum, MgrApprovedNum, BoardApprovedNum, AutoCheck, RefundsToReadyToPay, APAutomationEnableOverrideMS, APAutomationEnablePostToGL, APAutomationPostToGLDate, APAutomationEnableAPApproval, APAutomationAPApprovalDate, APAutomationEnableManagerApproval, APAutomationManagerApprovalDate)
+    VALUES (p_ClientID, p_Received, p_Validated, p_OnHold, p_PostedToGL, p_AutoPostToGL, p_APApproved, p_MgrApproved, p_BoardApproved, p_AllowBoardApprovedOverride, p_ReadyToPay, p_Rejected, p_ValidatedComp, p_PostedToGLComp, p_APApprovedComp, p_MgrApprovedComp, p_BoardApprovedComp, p_ReadyToPayComp, p_APApprovedNum, p_MgrApprovedNum, p_BoardApprovedNum, p_AutoCheck, p_RefundsToReadyToPay, p_APAutomationEnableOverrideMS, p_APAutomationEnablePostToGL, p_APAutomationPostToGLDate, p_APAutomationEnableAPApproval, p_APAutomationAPApprovalDate, p_APAutomationEnableManagerApproval, p_APAutomationManagerApprovalDate) RETURNING WorkflowID INTO NewID;
+  END IF;
+END $$;

@@ -831,3 +831,44 @@ ALTER TABLE Reports ADD COLUMN IF NOT EXISTS ReportType integer;
 ALTER TABLE Reports ADD COLUMN IF NOT EXISTS RefID integer;
 ALTER TABLE Reports ADD COLUMN IF NOT EXISTS HTML varchar;
 ALTER TABLE Reports ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+-- A client's invoice workflow (PaymentWorkflowDefinition).
+CREATE TABLE IF NOT EXISTS PaymentWorkflowDefinitions (WorkflowID serial PRIMARY KEY);
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS Received boolean;
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS Validated boolean;
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS OnHold boolean;
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS PostedToGL boolean;
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS AutoPostToGL boolean;
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS APApproved boolean;
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS MgrApproved boolean;
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS BoardApproved boolean;
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS AllowBoardApprovedOverride boolean;
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS ReadyToPay boolean;
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS Rejected boolean;
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS ValidatedComp boolean;
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS PostedToGLComp boolean;
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS APApprovedComp boolean;
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS MgrApprovedComp boolean;
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS BoardApprovedComp boolean;
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS ReadyToPayComp boolean;
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS APApprovedNum integer;
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS MgrApprovedNum integer;
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS BoardApprovedNum integer;
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS AutoCheck boolean;
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS RefundsToReadyToPay boolean;
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS APAutomationEnableOverrideMS boolean;
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS APAutomationEnablePostToGL boolean;
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS APAutomationPostToGLDate integer;
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS APAutomationEnableAPApproval boolean;
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS APAutomationAPApprovalDate integer;
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS APAutomationEnableManagerApproval boolean;
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS APAutomationManagerApprovalDate integer;
+ALTER TABLE PaymentWorkflowDefinitions ADD COLUMN IF NOT EXISTS ID integer GENERATED ALWAYS AS (WorkflowID) STORED;
+
+-- The posting codes and transaction accounts an ACH payment plan covers (ACHPaymentPlan).
+CREATE TABLE IF NOT EXISTS PaymentPlanPostingCodes (ACHPaymentPlanID integer NOT NULL, PostingCodeID integer NOT NULL);
+CREATE TABLE IF NOT EXISTS PaymentPlanTAccts (ACHPaymentPlanID integer NOT NULL, TAcctID integer NOT NULL);
+
+-- The objects a template is assigned to (Template: ItemType, ItemID, AssignState).
+CREATE TABLE IF NOT EXISTS TemplateAssignments (TemplateID integer NOT NULL, ItemType integer NOT NULL, ItemID integer NOT NULL, AssignState integer NOT NULL DEFAULT 0);
