@@ -203,8 +203,8 @@ BEGIN
   END IF;
 END $$;
 
--- An account with its client's module and AR basis and its alternate status name
--- (UnitAccount's constructor).
+-- An account with its client's module and AR basis, its alternate status name and its
+-- transaction account extension (UnitAccounts.TAcctExt; UnitAccount's constructor).
 DROP VIEW IF EXISTS UnitAccountDetail CASCADE;
 CREATE VIEW UnitAccountDetail AS
   SELECT ua.*, c.MainModule, c.ARBasis,
@@ -334,7 +334,8 @@ $$;
 -- time, and since the start of the client's fiscal year): the row Account's constructor reads.
 DROP VIEW IF EXISTS AccountDetail CASCADE;
 CREATE VIEW AccountDetail AS
-  SELECT a.*, t.AccountType, coalesce(t.DebitPositive, false) AS DebitPositive,
+  SELECT a.*,
+         t.AccountType, coalesce(t.DebitPositive, false) AS DebitPositive,
          (SELECT ac.CategoryName FROM AccountCategories ac WHERE ac.AcctCategoryID = a.AcctCategoryID) AS CategoryName,
          coalesce((SELECT sum(CASE WHEN g.Debit = coalesce(t.DebitPositive, true) THEN g.Amount ELSE -g.Amount END)
                    FROM GeneralLedger g WHERE g.AccountID = a.AccountID AND NOT coalesce(g.IsDeleted, false)), 0) AS Balance,
