@@ -584,11 +584,11 @@ CREATE OR REPLACE FUNCTION saveachdefinition(p_achdefinitionid integer, p_unitac
 LANGUAGE plpgsql AS $$
 BEGIN
   IF coalesce(p_achdefinitionid, 0) > 0 THEN
-    UPDATE ACHDefinitions SET UnitAccountID = p_unitaccountid, Name = p_name, ContactID = p_contactid, AccountType = p_accounttype, RoutingNumber = p_routingnumber, AccountNumber = p_accountnumber, BankName = p_bankname, IsActive = p_isactive WHERE ACHDefID = p_achdefinitionid;
+    UPDATE ACHDefinitions SET UnitAccountID = p_unitaccountid, Name = p_name, ContactID = p_contactid, AccountType = p_accounttype, RoutingNumber = p_routingnumber, AccountNumber = p_accountnumber, BankName = p_bankname, IsActive = p_isactive WHERE ACHDefinitionID = p_achdefinitionid;
     NewID := p_achdefinitionid;
   ELSE
     INSERT INTO ACHDefinitions (UnitAccountID, Name, ContactID, AccountType, RoutingNumber, AccountNumber, BankName, IsActive)
-    VALUES (p_unitaccountid, p_name, p_contactid, p_accounttype, p_routingnumber, p_accountnumber, p_bankname, p_isactive) RETURNING ACHDefID INTO NewID;
+    VALUES (p_unitaccountid, p_name, p_contactid, p_accounttype, p_routingnumber, p_accountnumber, p_bankname, p_isactive) RETURNING ACHDefinitionID INTO NewID;
   END IF;
 END $$;
 
@@ -597,11 +597,11 @@ CREATE OR REPLACE FUNCTION saveachpaymentplan(p_achpaymentplanid integer, p_unit
 LANGUAGE plpgsql AS $$
 BEGIN
   IF coalesce(p_achpaymentplanid, 0) > 0 THEN
-    UPDATE ACHPaymentPlans SET UnitAccountID = p_unitaccountid, ACHDefID = p_achdefinitionid, Name = p_name, IsManual = p_ismanual, IsActive = p_isactive, StartDate = p_startdate, EndDate = p_enddate, ManualAmount = p_manualamount, Distribution = p_distribution, PaymentPlanType = p_paymentplantype WHERE PaymentPlanID = p_achpaymentplanid;
+    UPDATE ACHPaymentPlans SET UnitAccountID = p_unitaccountid, ACHDefinitionID = p_achdefinitionid, Name = p_name, IsManual = p_ismanual, IsActive = p_isactive, StartDate = p_startdate, EndDate = p_enddate, ManualAmount = p_manualamount, Distribution = p_distribution, PaymentPlanType = p_paymentplantype WHERE ACHPaymentPlanID = p_achpaymentplanid;
     NewID := p_achpaymentplanid;
   ELSE
-    INSERT INTO ACHPaymentPlans (UnitAccountID, ACHDefID, Name, IsManual, IsActive, StartDate, EndDate, ManualAmount, Distribution, PaymentPlanType)
-    VALUES (p_unitaccountid, p_achdefinitionid, p_name, p_ismanual, p_isactive, p_startdate, p_enddate, p_manualamount, p_distribution, p_paymentplantype) RETURNING PaymentPlanID INTO NewID;
+    INSERT INTO ACHPaymentPlans (UnitAccountID, ACHDefinitionID, Name, IsManual, IsActive, StartDate, EndDate, ManualAmount, Distribution, PaymentPlanType)
+    VALUES (p_unitaccountid, p_achdefinitionid, p_name, p_ismanual, p_isactive, p_startdate, p_enddate, p_manualamount, p_distribution, p_paymentplantype) RETURNING ACHPaymentPlanID INTO NewID;
   END IF;
 END $$;
 
@@ -1535,9 +1535,9 @@ CREATE OR REPLACE FUNCTION LoadACHPaymentPlans(p_ACHDefinitionID integer) RETURN
   ACHDefinitionID integer, Name varchar, IsManual boolean, IsActive boolean, StartDate timestamp, EndDate timestamp,
   ManualAmount numeric, Distribution real, PaymentPlanType integer)
 LANGUAGE sql STABLE AS $$
-  SELECT p.PaymentPlanID, p.UnitAccountID, p.ACHDefID, p.Name::varchar, p.IsManual, p.IsActive, p.StartDate, p.EndDate, p.ManualAmount,
+  SELECT p.ACHPaymentPlanID, p.UnitAccountID, p.ACHDefinitionID, p.Name::varchar, p.IsManual, p.IsActive, p.StartDate, p.EndDate, p.ManualAmount,
          p.Distribution::real, p.PaymentPlanType
-  FROM ACHPaymentPlans p WHERE p.ACHDefID = $1 AND NOT p.IsDeleted ORDER BY p.PaymentPlanID
+  FROM ACHPaymentPlans p WHERE p.ACHDefinitionID = $1 AND NOT p.IsDeleted ORDER BY p.ACHPaymentPlanID
 $$;
 
 -- frmMatchOwner: "EXEC LoadAdvSearchData_Contacts <ClientID>, 1, <UserID>" -> the association's
@@ -2102,7 +2102,7 @@ $$;
 -- ACHPaymentPlan.Delete: "EXEC DeleteACHPaymentPlan <ACHPaymentPlanID>, <UserID>".
 CREATE OR REPLACE FUNCTION DeleteACHPaymentPlan(p_PlanID integer, p_UserID integer) RETURNS void
 LANGUAGE sql AS $$
-  UPDATE ACHPaymentPlans SET IsDeleted = true WHERE PaymentPlanID = $1
+  UPDATE ACHPaymentPlans SET IsDeleted = true WHERE ACHPaymentPlanID = $1
 $$;
 
 -- MaintenanceProblem.LoadActions: "EXEC LoadProblemActions <ProblemID>".

@@ -438,7 +438,7 @@ ALTER TABLE VendorNotes ADD COLUMN IF NOT EXISTS CreatedBy integer;
 ALTER TABLE VendorNotes ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
 -- Columns the other objects' saves write on tables of other groups.
-CREATE TABLE IF NOT EXISTS ACHDefinitions (ACHDefID serial PRIMARY KEY);
+CREATE TABLE IF NOT EXISTS ACHDefinitions (ACHDefinitionID serial PRIMARY KEY);
 ALTER TABLE ACHDefinitions ADD COLUMN IF NOT EXISTS UnitAccountID integer;
 ALTER TABLE ACHDefinitions ADD COLUMN IF NOT EXISTS Name varchar;
 ALTER TABLE ACHDefinitions ADD COLUMN IF NOT EXISTS ContactID integer;
@@ -449,7 +449,8 @@ ALTER TABLE ACHDefinitions ADD COLUMN IF NOT EXISTS BankName varchar;
 ALTER TABLE ACHDefinitions ADD COLUMN IF NOT EXISTS IsActive boolean;
 ALTER TABLE ACHDefinitions ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
-CREATE TABLE IF NOT EXISTS ACHPaymentPlans (PaymentPlanID serial PRIMARY KEY);
+CREATE TABLE IF NOT EXISTS ACHPaymentPlans (ACHPaymentPlanID serial PRIMARY KEY);
+ALTER TABLE ACHPaymentPlans ADD COLUMN IF NOT EXISTS ACHDefinitionID integer;
 ALTER TABLE ACHPaymentPlans ADD COLUMN IF NOT EXISTS UnitAccountID integer;
 ALTER TABLE ACHPaymentPlans ADD COLUMN IF NOT EXISTS Name varchar;
 ALTER TABLE ACHPaymentPlans ADD COLUMN IF NOT EXISTS IsManual boolean;
