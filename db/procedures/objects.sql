@@ -2267,3 +2267,106 @@ BEGIN
     VALUES (p_ClientID, p_Received, p_Validated, p_OnHold, p_PostedToGL, p_AutoPostToGL, p_APApproved, p_MgrApproved, p_BoardApproved, p_AllowBoardApprovedOverride, p_ReadyToPay, p_Rejected, p_ValidatedComp, p_PostedToGLComp, p_APApprovedComp, p_MgrApprovedComp, p_BoardApprovedComp, p_ReadyToPayComp, p_APApprovedNum, p_MgrApprovedNum, p_BoardApprovedNum, p_AutoCheck, p_RefundsToReadyToPay, p_APAutomationEnableOverrideMS, p_APAutomationEnablePostToGL, p_APAutomationPostToGLDate, p_APAutomationEnableAPApproval, p_APAutomationAPApprovalDate, p_APAutomationEnableManagerApproval, p_APAutomationManagerApprovalDate) RETURNING WorkflowID INTO NewID;
   END IF;
 END $$;
+
+-- ===== Deletes and clears =====
+
+-- The objects' Delete: "EXEC DeleteObject <ObjectType>, <ID>, <UserID>" flags the object's row deleted
+-- (or removes it where its table keeps no IsDeleted flag); ObjectType is the program's ObjectTypes value.
+CREATE OR REPLACE FUNCTION DeleteObject(p_ObjectType integer, p_ID integer, p_UserID integer) RETURNS void
+LANGUAGE plpgsql AS $$
+DECLARE t text; k text;
+BEGIN
+  SELECT m.t, m.k INTO t, k FROM (VALUES
+    (1, 'clients', 'clientid'), (2, 'groups', 'groupid'), (3, 'units', 'unitid'), (4, 'commonareas', 'commonareaid'),
+    (5, 'violations', 'violationid'), (10, 'employees', 'employeeid'), (11, 'roles', 'roleid'), (13, 'unitaccounts', 'unitaccountid'),
+    (14, 'vendors', 'vendorid'), (16, 'vendornotes', 'vendornoteid'), (22, 'notes', 'noteid'), (23, 'notecategories', 'categoryid'),
+    (24, 'contacts', 'contactid'), (25, 'clientcontacts', 'clientcontactid'), (26, 'familymembers', 'familymemberid'),
+    (27, 'picrecs', 'picrecid'), (28, 'employees', 'employeeid'), (29, 'billingrecords', 'billingrecordid'), (31, 'templates', 'templateid'),
+    (32, 'kbcategories', 'kbcatid'), (33, 'kbitems', 'kbitemid'), (34, 'notificationprocesses', 'processid'),
+    (35, 'notificationstages', 'stageid'), (36, 'kbitemoverrides', 'id'), (37, 'kbitemprocessoverrides', 'id'), (38, 'ccrs', 'ccrid'),
+    (39, 'violationactions', 'vactionid'), (40, 'hearings', 'hearingid'), (41, 'fines', 'fineid'), (42, 'printeddocuments', 'pdocid'),
+    (43, 'problemactions', 'pactionid'), (44, 'maintenanceproblems', 'problemid'), (52, 'insurance', 'insuranceid'),
+    (54, 'passbadgekeys', 'pbkid'), (55, 'vehicles', 'vehicleid'), (56, 'pets', 'petid'), (57, 'contactalternateaddresses', 'addressid'),
+    (58, 'materials', 'materialid'), (59, 'timematerialentries', 'tmid'), (60, 'emergencycontacts', 'ecid'), (61, 'inspections', 'inspectionid'),
+    (62, 'maintenancecategories', 'categoryid'), (67, 'versions', 'versionid'), (68, 'versionchanges', 'changeid'),
+    (69, 'delinquencystages', 'stageid'), (70, 'deposits', 'depositid'), (71, 'deposititems', 'deposititemid'), (72, 'insurance', 'insuranceid'),
+    (74, 'depositslipsettings', 'id'), (75, 'multiunitowners', 'muoid'), (76, 'fieldcodes', 'fieldcodeid'), (79, 'phones', 'phoneid'),
+    (80, 'emails', 'emailid'), (83, 'gldeposits', 'gldepositid'), (84, 'scheduleitems', 'itemid'), (90, 'applicants', 'applicantid'),
+    (92, 'contactgroups', 'groupid'), (97, 'documents', 'documentid')) AS m(o, t, k)
+  WHERE m.o = p_ObjectType;
+  IF t IS NULL OR to_regclass(t) IS NULL THEN RETURN; END IF;
+  IF EXISTS (SELECT 1 FROM information_schema.columns c WHERE c.table_schema = current_schema() AND c.table_name = t AND c.column_name = 'isdeleted') THEN
+    EXECUTE format('UPDATE %I SET IsDeleted = true WHERE %I = $1', t, k) USING p_ID;
+  ELSE
+    EXECUTE format('DELETE FROM %I WHERE %I = $1', t, k) USING p_ID;
+  END IF;
+END $$;
+
+-- Bank.Delete: "EXEC DeleteBank <BankID>, <UserID>".
+CREATE OR REPLACE FUNCTION DeleteBank(p_BankID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Banks SET IsDeleted = true WHERE BankID = $1
+$$;
+
+-- DocumentXXX.Delete: "EXEC DeleteDocument <DocumentID>, <UserID>".
+CREATE OR REPLACE FUNCTION DeleteDocument(p_DocumentID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Documents SET IsDeleted = true WHERE DocumentID = $1
+$$;
+
+-- Unit.SavePlatMap: "EXEC SavePolyData <MappingType>, <GroupID>, <UnitID>, <PolyID>, '<PolyData>', <UserID>" ->
+-- the shape's key (scalar): the home's plat map shape.
+CREATE OR REPLACE FUNCTION SavePolyData(p_MappingType integer, p_GroupID integer, p_UnitID integer, p_PolyID integer, p_PolyData text, p_UserID integer)
+RETURNS TABLE (PolyID integer)
+LANGUAGE plpgsql AS $$
+DECLARE v integer := coalesce(nullif(p_PolyID, 0), (SELECT coalesce(max(u.PolyID), 0) + 1 FROM Units u));
+BEGIN
+  UPDATE Units SET PolyID = v, PolyData = p_PolyData WHERE UnitID = p_UnitID;
+  RETURN QUERY SELECT v;
+END $$;
+
+-- Unit.DeletePlatMap, Group: "EXEC DeletePolyData <PolyID>" removes the shape.
+CREATE OR REPLACE FUNCTION DeletePolyData(p_PolyID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Units SET PolyID = NULL, PolyData = NULL WHERE PolyID = $1
+$$;
+
+-- ViolationMonitoredReason.Delete: "DeleteViolationMonitoredReason" (@ViolationMonitoredReasonID, @UserID).
+CREATE OR REPLACE FUNCTION DeleteViolationMonitoredReason(p_ReasonID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE ViolationMonitoredReasons SET IsDeleted = true WHERE ReasonID = $1
+$$;
+
+-- CFType: "ClearClientCFLink" (@ClientID, @CFTypeID, @UserID) unlinks the custom field type from the client.
+CREATE OR REPLACE FUNCTION ClearClientCFLink(p_ClientID integer, p_CFTypeID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM ClientCFLinks WHERE ClientID = $1 AND CFTypeID = $2
+$$;
+
+-- CaliberWebSettings: "SavePaymentProviderLink" (@ClientID, @PPID, @UserID) links a payment provider to the client.
+CREATE OR REPLACE FUNCTION SavePaymentProviderLink(p_ClientID integer, p_PPID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO LinkClientToPaymentProvider (ClientID, PPID) SELECT $1, $2
+  WHERE NOT EXISTS (SELECT 1 FROM LinkClientToPaymentProvider l WHERE l.ClientID = $1 AND l.PPID = $2)
+$$;
+
+-- CaliberWebSettings: "ClearPaymentProviderLink" (@ClientID, @PPID, @UserID) unlinks it.
+CREATE OR REPLACE FUNCTION ClearPaymentProviderLink(p_ClientID integer, p_PPID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM LinkClientToPaymentProvider WHERE ClientID = $1 AND PPID = $2
+$$;
+
+-- UnitAccount.Save (a new account): "EXEC UpdateNextDuesAmounts <UnitAccountID>, <ClientID>, '<start>', '<end>'" ->
+-- the account's NextDuesAmount: its charges posted in the window (next month).
+CREATE OR REPLACE FUNCTION UpdateNextDuesAmounts(p_UnitAccountID integer, p_ClientID integer, p_Start timestamp, p_End timestamp) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE UnitAccounts ua SET NextDuesAmount = coalesce((SELECT sum(a.Amount) FROM ARTransactions a JOIN PostingCodes pc ON pc.PostingCodeID = a.PostingCodeID AND pc.Type = 0
+                                                       WHERE a.UnitAccountID = ua.UnitAccountID AND a.PostingDate BETWEEN $3 AND $4 AND NOT a.IsDeleted AND NOT a.Reversed), 0)
+  WHERE ua.UnitAccountID = $1 AND ua.ClientID = $2
+$$;
+
+-- CommonFunctions.GetNextDuesAmount: "EXEC GetNextDuesAmountForUnitAccount <UnitAccountID>" (scalar).
+CREATE OR REPLACE FUNCTION GetNextDuesAmountForUnitAccount(p_UnitAccountID integer) RETURNS TABLE (NextDuesAmount numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(ua.NextDuesAmount, 0) FROM UnitAccounts ua WHERE ua.UnitAccountID = $1
+$$;

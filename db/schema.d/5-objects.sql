@@ -872,3 +872,9 @@ CREATE TABLE IF NOT EXISTS PaymentPlanTAccts (ACHPaymentPlanID integer NOT NULL,
 
 -- The objects a template is assigned to (Template: ItemType, ItemID, AssignState).
 CREATE TABLE IF NOT EXISTS TemplateAssignments (TemplateID integer NOT NULL, ItemType integer NOT NULL, ItemID integer NOT NULL, AssignState integer NOT NULL DEFAULT 0);
+
+-- The custom field types linked to a client (CFType).
+CREATE TABLE IF NOT EXISTS ClientCFLinks (ClientID integer NOT NULL, CFTypeID integer NOT NULL);
+
+-- The payment providers a client's web site offers (SavePaymentProviderLink, ClearPaymentProviderLink).
+CREATE TABLE IF NOT EXISTS LinkClientToPaymentProvider (ClientID integer NOT NULL, PPID integer NOT NULL);
