@@ -2370,3 +2370,264 @@ CREATE OR REPLACE FUNCTION GetNextDuesAmountForUnitAccount(p_UnitAccountID integ
 LANGUAGE sql STABLE AS $$
   SELECT coalesce(ua.NextDuesAmount, 0) FROM UnitAccounts ua WHERE ua.UnitAccountID = $1
 $$;
+
+-- ===== Lookups =====
+
+-- ARTransaction.ReverseEntry: "EXEC GetAppliedInterestTransactions <ARTransactionID>" -> the interest applied
+-- to the charge (AppliedInterestID, InterestARTransactionID, AppliedInterestARTransactionID, the interest entry).
+CREATE OR REPLACE FUNCTION GetAppliedInterestTransactions(p_ARTransactionID integer) RETURNS TABLE (AppliedInterestID integer,
+  InterestARTransactionID integer, AppliedInterestARTransactionID integer, AppliedInterestAmount numeric, ARTransactionID integer,
+  PostingDate timestamp, PostingCodeID integer, Amount numeric, Description varchar, UnitAccountID integer, TAcctID integer, ClientID integer,
+  GLTransactionID integer, PaymentType integer, RefNumber varchar, Source integer, BatchID integer, SplitLinkID integer, Reversed boolean,
+  ReversalID integer, ChangedID integer, Refund boolean, RefundInvoiceID integer, ARBasis integer, ACH boolean, ACHDefID integer,
+  DelinquencyID integer, CCID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT ai.ID, ai.InterestARTransactionID, ai.ARTransactionID, ai.Amount, a.ARTransactionID, a.PostingDate, a.PostingCodeID,
+         a.Amount, a.Description::varchar, a.UnitAccountID, a.TAcctID, a.ClientID, a.GLTransactionID, a.PaymentType, a.RefNumber::varchar, a.Source,
+         a.BatchID, a.SplitLinkID, a.Reversed, a.ReversalID, a.ChangedID, a.Refund, a.RefundInvoiceID, a.ARBasis, a.ACH, a.ACHDefID,
+         a.DelinquencyID, a.CCID
+  FROM AppliedInterest ai JOIN ARTransactions a ON a.ARTransactionID = ai.InterestARTransactionID
+  WHERE ai.ARTransactionID = $1 AND NOT ai.IsDeleted
+$$;
+
+-- ARTransaction.ReverseEntry: "EXEC GetAppliedInterestTransactionsFromInterestTransactionID <ARTransactionID>"
+-- -> the same, found from the interest entry.
+CREATE OR REPLACE FUNCTION GetAppliedInterestTransactionsFromInterestTransactionID(p_ARTransactionID integer) RETURNS TABLE (AppliedInterestID integer,
+  InterestARTransactionID integer, AppliedInterestARTransactionID integer, AppliedInterestAmount numeric, ARTransactionID integer,
+  PostingDate timestamp, PostingCodeID integer, Amount numeric, Description varchar, UnitAccountID integer, TAcctID integer, ClientID integer,
+  GLTransactionID integer, PaymentType integer, RefNumber varchar, Source integer, BatchID integer, SplitLinkID integer, Reversed boolean,
+  ReversalID integer, ChangedID integer, Refund boolean, RefundInvoiceID integer, ARBasis integer, ACH boolean, ACHDefID integer,
+  DelinquencyID integer, CCID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT ai.ID, ai.InterestARTransactionID, ai.ARTransactionID, ai.Amount, a.ARTransactionID, a.PostingDate, a.PostingCodeID,
+         a.Amount, a.Description::varchar, a.UnitAccountID, a.TAcctID, a.ClientID, a.GLTransactionID, a.PaymentType, a.RefNumber::varchar, a.Source,
+         a.BatchID, a.SplitLinkID, a.Reversed, a.ReversalID, a.ChangedID, a.Refund, a.RefundInvoiceID, a.ARBasis, a.ACH, a.ACHDefID,
+         a.DelinquencyID, a.CCID
+  FROM AppliedInterest ai JOIN ARTransactions a ON a.ARTransactionID = ai.InterestARTransactionID
+  WHERE ai.InterestARTransactionID = $1 AND NOT ai.IsDeleted
+$$;
+
+-- ARTransaction: "EXEC ClearAppliedInterestTransactions <AppliedInterestID>" removes an interest application.
+CREATE OR REPLACE FUNCTION ClearAppliedInterestTransactions(p_AppliedInterestID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE AppliedInterest SET IsDeleted = true WHERE ID = $1
+$$;
+
+-- ARTransaction: "EXEC UpdateAppliedInterestLinks <InterestARTransactionID>, <NewARTransactionID>" moves the
+-- interest's applications to the new entry.
+CREATE OR REPLACE FUNCTION UpdateAppliedInterestLinks(p_InterestARTransactionID integer, p_ARTransactionID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE AppliedInterest SET ARTransactionID = $2 WHERE InterestARTransactionID = $1 AND NOT IsDeleted
+$$;
+
+-- ARTransaction.ReverseEntry: "ClearAppliedInterestByARTransactionID" (@ARInterestTransactionID, @UserID).
+CREATE OR REPLACE FUNCTION ClearAppliedInterestByARTransactionID(p_ARTransactionID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE AppliedInterest SET IsDeleted = true WHERE (ARTransactionID = $1 OR InterestARTransactionID = $1) AND NOT IsDeleted
+$$;
+
+-- ARTransaction.ReverseEntry, Invoice.Void: "ClearAppliedPaymentByARTransactionID" (@ARTransactionID,
+-- @InputPostingDate, @UserID) takes back the payments applied to or from the entry.
+CREATE OR REPLACE FUNCTION ClearAppliedPaymentByARTransactionID(p_ARTransactionID integer, p_PostingDate timestamp, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE AppliedPayments SET IsDeleted = true WHERE (ARTransChargeID = $1 OR ARTransPaymentID = $1) AND NOT IsDeleted
+$$;
+
+-- ARTransaction: "EXEC UpdateAppliedPaymentsLinkage <OldARTransactionID>, <NewARTransactionID>, <UserID>"
+-- moves the payment applications from one entry to another.
+CREATE OR REPLACE FUNCTION UpdateAppliedPaymentsLinkage(p_OldID integer, p_NewID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE AppliedPayments SET ARTransPaymentID = $2 WHERE ARTransPaymentID = $1 AND NOT IsDeleted;
+  UPDATE AppliedPayments SET ARTransChargeID = $2 WHERE ARTransChargeID = $1 AND NOT IsDeleted;
+$$;
+
+-- AppliedPayment.Save: "AR_SavePaymentApplication" (@ID, @ARTransChargeID, @ARTransPaymentID, @Amount,
+-- @GLTransactionID, @PostingDate, @ApplicationType, @UserID; @NewID out) applies a payment to a charge.
+CREATE OR REPLACE FUNCTION AR_SavePaymentApplication(p_ID integer, p_ARTransChargeID integer, p_ARTransPaymentID integer, p_Amount numeric,
+  p_GLTransactionID integer, p_PostingDate timestamp, p_ApplicationType integer, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_ID, 0) > 0 THEN
+    UPDATE AppliedPayments SET ARTransChargeID = p_ARTransChargeID, ARTransPaymentID = p_ARTransPaymentID, Amount = p_Amount,
+           GLTransactionID = p_GLTransactionID, PostingDate = p_PostingDate, ApplicationType = p_ApplicationType WHERE ID = p_ID;
+    NewID := p_ID;
+  ELSE
+    INSERT INTO AppliedPayments (ARTransChargeID, ARTransPaymentID, Amount, GLTransactionID, PostingDate, ApplicationType)
+    VALUES (p_ARTransChargeID, p_ARTransPaymentID, p_Amount, p_GLTransactionID, p_PostingDate, p_ApplicationType) RETURNING ID INTO NewID;
+  END IF;
+END $$;
+
+-- ARTransaction.ReverseEntry: "EXEC ConfirmReversalScenario <ARTransactionID>, <TokenID>" -> true when the
+-- reversal the token stands for has written its entry (one reversing the transaction exists).
+CREATE OR REPLACE FUNCTION ConfirmReversalScenario(p_ARTransactionID integer, p_TokenID integer) RETURNS TABLE (Confirmed boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT EXISTS (SELECT 1 FROM ARTransactions a WHERE a.ReversalID = $1 AND NOT a.IsDeleted) OR
+         coalesce((SELECT r.Reversed FROM ARTransactions r WHERE r.ARTransactionID = $1), false)
+$$;
+
+-- GetArchiveSettings: the archive options (ArchiveOptions.Load).
+CREATE OR REPLACE FUNCTION GetArchiveSettings() RETURNS SETOF ArchiveOptions
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ArchiveOptions ORDER BY ID DESC LIMIT 1
+$$;
+
+-- ArchiveOptions.Save: "EXEC SaveArchiveOptions <SaveLettersOption>, <Archive>, ..." -> the archive options (one row).
+CREATE OR REPLACE FUNCTION SaveArchiveOptions(p_SaveLettersOption integer, p_Archive integer, p_PrintedDocuments integer, p_CheckStubImages integer, p_Documents integer,
+  p_Statements integer, p_Pictures integer, p_Months integer, p_FilePath varchar) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM ArchiveOptions;
+  INSERT INTO ArchiveOptions (SaveLettersOption, Archive, PrintedDocuments, CheckStubImages, Documents, Statements, Pictures, Months, FilePath)
+  VALUES ($1, $2 <> 0, $3 <> 0, $4 <> 0, $5 <> 0, $6 <> 0, $7 <> 0, $8, $9);
+$$;
+
+-- Billing: "EXEC GetBillingExceptionsByClient <ClientID>" -> the late fee and billing exceptions of the
+-- client's accounts (UnitAccountID, the exception and the billing records it covers).
+CREATE OR REPLACE FUNCTION GetBillingExceptionsByClient(p_ClientID integer) RETURNS TABLE (ExceptionID integer, UnitAccountID integer,
+  ExceptionType integer, EndDate timestamp, BillingRecordID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT e.ExceptionID, e.UnitAccountID, e.ExceptionType, e.EndDate, l.BillingRecordID
+  FROM LateFeeExceptions e JOIN UnitAccounts ua ON ua.UnitAccountID = e.UnitAccountID LEFT JOIN ExceptionBRLinks l ON l.ExceptionID = e.ExceptionID
+  WHERE ua.ClientID = $1 AND NOT e.IsDeleted
+$$;
+
+-- frmViewPostableTransactions: "GetBillingRecordsForUnitAccountID" (@UnitAccountID) -> the billing records that
+-- bill the account's client (Name, Description, StartDate, EndDate, Frequency).
+CREATE OR REPLACE FUNCTION GetBillingRecordsForUnitAccountID(p_UnitAccountID integer) RETURNS SETOF BillingRecords
+LANGUAGE sql STABLE AS $$
+  SELECT b.* FROM BillingRecords b JOIN UnitAccounts ua ON ua.ClientID = b.ClientID WHERE ua.UnitAccountID = $1 AND NOT b.IsDeleted ORDER BY b.Name
+$$;
+
+-- frmSelectClientContactEmails: "EXEC GetClientContactGroupsAndEmailAddresses <ClientID>" -> the client's
+-- contact groups (GroupID, GroupName); the callers read the group members' e-mails as a second table.
+CREATE OR REPLACE FUNCTION GetClientContactGroupsAndEmailAddresses(p_ClientID integer) RETURNS TABLE (GroupID integer, GroupName varchar, Email varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT g.GroupID, g.GroupName::varchar, e.Email::varchar
+  FROM ContactGroups g LEFT JOIN LinkContactToContactGroup l ON l.ContactGroupID = g.GroupID
+  LEFT JOIN Emails e ON e.RefType = 25 AND e.RefID = l.ContactID AND NOT e.IsDeleted
+  WHERE g.ClientID = $1 AND NOT g.IsDeleted ORDER BY g.GroupName
+$$;
+
+-- DirectoryListingOption: "EXEC GetClientDirectoryListOptOutOptions <ClientID>, <ListingObjectType>".
+CREATE OR REPLACE FUNCTION GetClientDirectoryListOptOutOptions(p_ClientID integer, p_ListingObjectType integer) RETURNS SETOF DirectoryListingOptions
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM DirectoryListingOptions d WHERE d.ClientID = $1 AND d.ListingObjectType = $2 ORDER BY d.OptionID DESC LIMIT 1
+$$;
+
+-- HeaderLogo, ReportBase: "GetClientHeaderLogo" (@ClientID, @RefType) -> the client's logo for the use.
+CREATE OR REPLACE FUNCTION GetClientHeaderLogo(p_ClientID integer, p_RefType integer) RETURNS SETOF ClientHeaderLogos
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ClientHeaderLogos l WHERE l.ClientID = $1 AND (coalesce($2, 0) = 0 OR l.RefType = $2) AND NOT l.IsDeleted ORDER BY l.LogoID DESC LIMIT 1
+$$;
+
+-- Bank: "EXEC GetClientIDsPerBank <BankID>" -> the clients with an account at the bank.
+CREATE OR REPLACE FUNCTION GetClientIDsPerBank(p_BankID integer) RETURNS TABLE (ClientID integer, ClientName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT DISTINCT c.ClientID, c.ClientName::varchar FROM Accounts a JOIN Clients c ON c.ClientID = a.ClientID
+  WHERE a.BankID = $1 AND NOT a.IsDeleted AND NOT c.IsDeleted ORDER BY 2
+$$;
+
+-- DelinquencyProcess: "GetDelinquencyCountForDelinquencyProcess" (@ProcessID) -> the delinquencies in the process (scalar).
+CREATE OR REPLACE FUNCTION GetDelinquencyCountForDelinquencyProcess(p_ProcessID integer) RETURNS TABLE (DelinquencyCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT count(*)::integer FROM Delinquencies d WHERE d.ProcessID = $1 AND NOT d.IsDeleted
+$$;
+
+-- DelinquencyStage: "GetDelinquencyCountForDelinquencyStage" (@StageID) -> the delinquencies at the stage (scalar).
+CREATE OR REPLACE FUNCTION GetDelinquencyCountForDelinquencyStage(p_StageID integer) RETURNS TABLE (DelinquencyCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT count(*)::integer FROM Delinquencies d WHERE d.StageID = $1 AND NOT d.IsDeleted
+$$;
+
+-- Group.LoadStats: "EXEC GetGroupStats <GroupID>" -> counts of the group's homes, common areas, violations and problems.
+CREATE OR REPLACE FUNCTION GetGroupStats(p_GroupID integer) RETURNS TABLE (UnitCount integer, CACount integer, OpenViolationCount integer,
+  PastDueCount integer, OpenMaintenanceProblems integer, MonitoredCount integer, Score integer)
+LANGUAGE sql STABLE AS $$
+  SELECT (SELECT count(*)::integer FROM Units u WHERE u.GroupID = $1 AND NOT u.IsDeleted),
+         (SELECT count(*)::integer FROM CommonAreas c WHERE c.GroupID = $1 AND NOT c.IsDeleted),
+         (SELECT count(*)::integer FROM Violations v WHERE v.GroupID = $1 AND v.ClosedDate IS NULL AND NOT v.IsDeleted),
+         (SELECT count(*)::integer FROM Violations v WHERE v.GroupID = $1 AND v.ClosedDate IS NULL AND NOT v.IsDeleted
+            AND EXISTS (SELECT 1 FROM ViolationActions a WHERE a.ViolationID = v.ViolationID AND a.ManualNextActionDate < LOCALTIMESTAMP AND NOT a.IsDeleted)),
+         (SELECT count(*)::integer FROM MaintenanceProblems m WHERE m.GroupID = $1 AND m.Status = 0 AND NOT m.IsDeleted),
+         (SELECT count(*)::integer FROM Violations v WHERE v.GroupID = $1 AND v.ClosedDate IS NULL AND v.Status = 2 AND NOT v.IsDeleted),
+         0
+$$;
+
+-- KBCategory: "GetKBCatSingle" (@KBCatID).
+CREATE OR REPLACE FUNCTION GetKBCatSingle(p_KBCatID integer) RETURNS SETOF KBCategories
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM KBCategories k WHERE k.KBCatID = $1
+$$;
+
+-- KBItem: "GetKBItemSingle" (@KBItemID).
+CREATE OR REPLACE FUNCTION GetKBItemSingle(p_KBItemID integer) RETURNS SETOF KBItems
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM KBItems k WHERE k.KBItemID = $1
+$$;
+
+-- KBCategory.Delete: "GetKBCatUsageCount" (@KBCatID) -> Count of the violations and problems filed under it.
+CREATE OR REPLACE FUNCTION GetKBCatUsageCount(p_KBCatID integer) RETURNS TABLE (Count integer)
+LANGUAGE sql STABLE AS $$
+  SELECT ((SELECT count(*) FROM Violations v WHERE v.KBCatID = $1 AND NOT v.IsDeleted) + (SELECT count(*) FROM MaintenanceProblems m WHERE m.KBCatID = $1 AND NOT m.IsDeleted))::integer
+$$;
+
+-- KBItem.Delete: "GetKBItemUsageCount" (@KBItemID) -> Count of the violations and problems filed under it.
+CREATE OR REPLACE FUNCTION GetKBItemUsageCount(p_KBItemID integer) RETURNS TABLE (Count integer)
+LANGUAGE sql STABLE AS $$
+  SELECT ((SELECT count(*) FROM Violations v WHERE v.KBItemID = $1 AND NOT v.IsDeleted) + (SELECT count(*) FROM MaintenanceProblems m WHERE m.KBItemID = $1 AND NOT m.IsDeleted))::integer
+$$;
+
+-- KBCategory.Save: "SaveKBCategory" (@KBCatID, @KBCatType, @CategoryName, @Inactive, @UserID; @NewID out).
+CREATE OR REPLACE FUNCTION SaveKBCategory(p_KBCatID integer, p_KBCatType integer, p_CategoryName varchar, p_Inactive boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_KBCatID, 0) > 0 THEN
+    UPDATE KBCategories SET CategoryName = p_CategoryName, KBCatType = p_KBCatType, Inactive = p_Inactive WHERE KBCatID = p_KBCatID;
+    NewID := p_KBCatID;
+  ELSE
+    INSERT INTO KBCategories (CategoryName, KBCatType, Inactive, CreatedBy) VALUES (p_CategoryName, p_KBCatType, p_Inactive, p_UserID) RETURNING KBCatID INTO NewID;
+  END IF;
+END $$;
+
+-- The lockbox files: "EXEC GetLockboxCodesForClientIDAndBankID <ClientID>, <BankID>" -> the lockbox codes of the
+-- client's posting codes.
+CREATE OR REPLACE FUNCTION GetLockboxCodesForClientIDAndBankID(p_ClientID integer, p_BankID integer) RETURNS TABLE (LockboxCode varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT DISTINCT pc.LockboxCode::varchar FROM PostingCodes pc WHERE pc.ClientID = $1 AND pc.LockBoxFlag AND coalesce(pc.LockboxCode, '') <> '' AND NOT pc.IsDeleted
+$$;
+
+-- CPGClient: "EXEC CPG_GetLockboxCodesForClientID <ClientID>" -> the client's lockbox codes.
+CREATE OR REPLACE FUNCTION CPG_GetLockboxCodesForClientID(p_ClientID integer) RETURNS TABLE (LockboxCode varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT DISTINCT pc.LockboxCode::varchar FROM PostingCodes pc WHERE pc.ClientID = $1 AND pc.LockBoxFlag AND coalesce(pc.LockboxCode, '') <> '' AND NOT pc.IsDeleted
+$$;
+
+-- SyncItem: "EXEC CPG_LoadClients '<ClientID,ClientID,...>'" -> the listed clients.
+CREATE OR REPLACE FUNCTION CPG_LoadClients(p_ClientIDs text) RETURNS SETOF ClientDetail
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ClientDetail c WHERE c.ClientID::text = ANY (string_to_array(replace(coalesce($1, ''), ' ', ''), ',')) ORDER BY c.ClientName
+$$;
+
+-- Violation: "EXEC GetNextViolationNumberByGroupID <GroupID>" -> the next violation number in the group (scalar).
+CREATE OR REPLACE FUNCTION GetNextViolationNumberByGroupID(p_GroupID integer) RETURNS TABLE (NextNumber integer)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(max(CASE WHEN v.ViolationNumber::text ~ '^[0-9]+$' THEN v.ViolationNumber::text::integer END), 0) + 1 FROM Violations v WHERE v.GroupID = $1
+$$;
+
+-- MaintenanceProblem: "EXEC GetNextWorkOrderNumberByGroupID <GroupID>" -> the next work order number (scalar).
+CREATE OR REPLACE FUNCTION GetNextWorkOrderNumberByGroupID(p_GroupID integer) RETURNS TABLE (NextNumber integer)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(max(CASE WHEN m.WorkOrderNumber::text ~ '^[0-9]+$' THEN m.WorkOrderNumber::text::integer END), 0) + 1 FROM MaintenanceProblems m WHERE m.GroupID = $1
+$$;
+
+-- The e-mail senders: "EXEC GetEmailSMTPHost" -> the company's SMTP host setting (scalar).
+CREATE OR REPLACE FUNCTION GetEmailSMTPHost() RETURNS TABLE (SMTPHost text)
+LANGUAGE sql STABLE AS $$
+  SELECT s.SettingValue FROM Settings s WHERE s.SettingName = 'SMTPHost' ORDER BY s.SettingID LIMIT 1
+$$;
+
+-- AppliedPaymentProcess: "EXEC InsertErrorLog 0, -99, '<message>'" -> a row of ErrorLog.
+-- (Data.LogError and frmInvoiceEntry send the same three: @RefType, @UserID, @Text.)
+CREATE OR REPLACE FUNCTION InsertErrorLog(p_RefType integer, p_RefID integer, p_Text text) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO ErrorLog (RefType, RefID, Text) VALUES ($1, $2, $3)
+$$;

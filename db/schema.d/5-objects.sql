@@ -878,3 +878,22 @@ CREATE TABLE IF NOT EXISTS ClientCFLinks (ClientID integer NOT NULL, CFTypeID in
 
 -- The payment providers a client's web site offers (SavePaymentProviderLink, ClearPaymentProviderLink).
 CREATE TABLE IF NOT EXISTS LinkClientToPaymentProvider (ClientID integer NOT NULL, PPID integer NOT NULL);
+
+-- The archive options (ArchiveOptions: SaveArchiveOptions, GetArchiveSettings): one row.
+CREATE TABLE IF NOT EXISTS ArchiveOptions (ID serial PRIMARY KEY);
+ALTER TABLE ArchiveOptions ADD COLUMN IF NOT EXISTS SaveLettersOption integer NOT NULL DEFAULT 0;
+ALTER TABLE ArchiveOptions ADD COLUMN IF NOT EXISTS Archive boolean NOT NULL DEFAULT false;
+ALTER TABLE ArchiveOptions ADD COLUMN IF NOT EXISTS PrintedDocuments boolean NOT NULL DEFAULT false;
+ALTER TABLE ArchiveOptions ADD COLUMN IF NOT EXISTS CheckStubImages boolean NOT NULL DEFAULT false;
+ALTER TABLE ArchiveOptions ADD COLUMN IF NOT EXISTS Documents boolean NOT NULL DEFAULT false;
+ALTER TABLE ArchiveOptions ADD COLUMN IF NOT EXISTS Statements boolean NOT NULL DEFAULT false;
+ALTER TABLE ArchiveOptions ADD COLUMN IF NOT EXISTS Pictures boolean NOT NULL DEFAULT false;
+ALTER TABLE ArchiveOptions ADD COLUMN IF NOT EXISTS Months integer NOT NULL DEFAULT 0;
+ALTER TABLE ArchiveOptions ADD COLUMN IF NOT EXISTS FilePath varchar(255);
+
+-- Errors the program records (InsertErrorLog).
+CREATE TABLE IF NOT EXISTS ErrorLog (ErrorLogID serial PRIMARY KEY);
+ALTER TABLE ErrorLog ADD COLUMN IF NOT EXISTS RefType integer;
+ALTER TABLE ErrorLog ADD COLUMN IF NOT EXISTS RefID integer;
+ALTER TABLE ErrorLog ADD COLUMN IF NOT EXISTS Text text;
+ALTER TABLE ErrorLog ADD COLUMN IF NOT EXISTS LogDate timestamp NOT NULL DEFAULT LOCALTIMESTAMP;

@@ -1152,3 +1152,13 @@ BEGIN
   END LOOP;
 END $$;
 ALTER TABLE UnitAccounts ADD COLUMN IF NOT EXISTS NextDuesAmount numeric(19,4) NOT NULL DEFAULT 0;
+ALTER TABLE AppliedInterest ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+CREATE TABLE IF NOT EXISTS Delinquencies (DelinquencyID serial PRIMARY KEY);
+ALTER TABLE Delinquencies ADD COLUMN IF NOT EXISTS ProcessID integer;
+ALTER TABLE Delinquencies ADD COLUMN IF NOT EXISTS StageID integer;
+ALTER TABLE Delinquencies ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+ALTER TABLE KBCategories ADD COLUMN IF NOT EXISTS Inactive boolean NOT NULL DEFAULT false;
+CREATE TABLE IF NOT EXISTS BillingRecords (BillingRecordID serial PRIMARY KEY);
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS Name varchar(100);
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
