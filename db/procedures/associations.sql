@@ -178,21 +178,27 @@ RETURNS void LANGUAGE sql AS $$
   WHERE NOT f.IsDeleted AND NOT EXISTS (SELECT 1 FROM FactSheetItemClientPreferences p WHERE p.FactSheetItemID = f.ID AND p.ClientID = $1)
 $$;
 
--- frmAttributeDataSetup / frmUnitDetailsNew: the attribute categories of a kind of record
--- (ObjectType, 3 homes) and their attributes with the record's values. The callers read the
--- categories as Tables(0) and the attributes as Tables(1); the stand-in hands over one result
--- set, the categories with their attributes joined in (a category without attributes once).
+-- frmAttributeDataSetup / frmUnitDetailsNew: two tables, the attribute categories of a kind of
+-- record (ObjectType, 3 homes; a tree by ParentID) and their attributes with the record's values
+-- (RefID). Each is handed over as a cursor (the stand-in reads a procedure's several result sets
+-- so). (Its first form returned one joined table: dropped, as a return type can't be replaced.)
+DROP FUNCTION IF EXISTS LoadAttributes(integer, integer);
 CREATE OR REPLACE FUNCTION LoadAttributes(ObjectType integer, RefID integer)
-RETURNS TABLE (CategoryID integer, ParentID integer, CategoryName varchar, CategoryDisplayOrder integer, AttributeID integer, Attribute varchar,
-               DataType varchar, DisplayOrder integer, AttributeDataID integer, AttributeData text)
-LANGUAGE sql STABLE AS $$
-  SELECT c.CategoryID, c.ParentID, c.CategoryName, c.DisplayOrder, a.AttributeID, a.Attribute, a.DataType, a.DisplayOrder, d.ID, d.AttributeData
-  FROM AttributeCategories c
-  LEFT JOIN Attributes a ON a.CategoryID = c.CategoryID AND NOT a.IsDeleted
-  LEFT JOIN AttributeData d ON d.AttributeID = a.AttributeID AND d.ObjectType = $1 AND d.RefID = $2
-  WHERE NOT c.IsDeleted AND c.ObjectType = $1
-  ORDER BY c.ParentID, c.DisplayOrder, c.CategoryName, a.DisplayOrder
-$$;
+RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+BEGIN
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadattributes_categories') THEN EXECUTE 'CLOSE loadattributes_categories'; END IF;
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadattributes_attributes') THEN EXECUTE 'CLOSE loadattributes_attributes'; END IF;
+  EXECUTE 'DECLARE loadattributes_categories CURSOR WITH HOLD FOR
+    SELECT c.CategoryID, c.ObjectType, c.ParentID, c.CategoryName, c.DisplayOrder FROM AttributeCategories c
+    WHERE NOT c.IsDeleted AND c.ObjectType = $1 ORDER BY c.ParentID, c.DisplayOrder, c.CategoryName' USING $1;
+  EXECUTE 'DECLARE loadattributes_attributes CURSOR WITH HOLD FOR
+    SELECT a.AttributeID, a.CategoryID, a.Attribute, a.DataType, a.DisplayOrder, d.ID AS AttributeDataID, d.AttributeData
+    FROM Attributes a JOIN AttributeCategories c ON c.CategoryID = a.CategoryID AND NOT c.IsDeleted AND c.ObjectType = $1
+    LEFT JOIN AttributeData d ON d.AttributeID = a.AttributeID AND d.ObjectType = $1 AND d.RefID = $2
+    WHERE NOT a.IsDeleted ORDER BY a.CategoryID, a.DisplayOrder, a.Attribute' USING $1, $2;
+  RETURN NEXT 'loadattributes_categories';
+  RETURN NEXT 'loadattributes_attributes';
+END $$;
 
 -- frmChangeClientDetailsInfo (and the delinquency and letter forms): the templates of a usage
 -- type that the association may use (its own and those for every association).

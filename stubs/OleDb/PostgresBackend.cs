@@ -44,8 +44,20 @@ namespace System.Data.OleDb
 
         public override void ChangeDatabase(string database) => _cn.ChangeDatabase(database);
 
-        public override DbDataReader ExecuteReader(OleDbCommand command, CommandBehavior behavior) =>
-            Build(command, out _).ExecuteReader(behavior & ~(CommandBehavior.CloseConnection | CommandBehavior.SequentialAccess));
+        /// <summary>A procedure that fills several tables (a stored procedure with several result
+        /// sets) hands back one row per table: the name of a cursor (declared WITH HOLD) over its
+        /// rows; the reader then gives those cursors' rows as its result sets, in that order.</summary>
+        public override DbDataReader ExecuteReader(OleDbCommand command, CommandBehavior behavior)
+        {
+            var cmd = Build(command, out _);
+            behavior &= ~(CommandBehavior.CloseConnection | CommandBehavior.SequentialAccess);
+            var r = cmd.ExecuteReader(behavior);
+            if (r.FieldCount != 1 || r.GetDataTypeName(0) != "refcursor") return r;
+            var cursors = new List<string>();
+            using (r) while (r.Read()) cursors.Add("FETCH ALL FROM \"" + r.GetString(0).Replace("\"", "\"\"") + "\"");
+            if (cursors.Count == 0) cursors.Add("SELECT NULL WHERE false");
+            return new NpgsqlCommand(string.Join("; ", cursors), _cn) { Transaction = cmd.Transaction }.ExecuteReader(behavior);
+        }
 
         public override int ExecuteNonQuery(OleDbCommand command)
         {

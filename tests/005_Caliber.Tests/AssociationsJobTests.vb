@@ -69,6 +69,27 @@ Public Class AssociationsJobTests
                 End Sub)
     End Sub
 
+    ' Association setup, attribute data: the categories of home attributes come as a tree, and a
+    ' category's attributes as its grid (frmAttributeDataSetup; two result sets of one call).
+    <Fact>
+    Public Sub AttributeDataSetup_ShowsTheCategoryTree_AndACategorysAttributes()
+        Exec("DELETE FROM AttributeData; DELETE FROM Attributes; DELETE FROM AttributeCategories;" &
+             "INSERT INTO AttributeCategories (CategoryID, ObjectType, ParentID, CategoryName, DisplayOrder) VALUES (1, 3, 0, 'Exterior', 1), (2, 3, 1, 'Roof', 1), (3, 13, 0, 'Other kind', 1);" &
+             "INSERT INTO Attributes (AttributeID, CategoryID, Attribute, DataType, DisplayOrder) VALUES (1, 2, 'Roof Type', 'string', 1), (2, 2, 'Roof Year', 'integer', 2), (3, 1, 'Siding', 'string', 1)")
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmAttributeDataSetup()
+                        Invoke(f, "LoadAttributeData")
+                        Dim tree = CType(Member(f, "tvMain"), DevExpress.XtraTreeList.TreeList)
+                        Dim exterior = tree.Nodes(0).Nodes(0)
+                        Assert.Equal("Exterior", exterior.GetValue(0).ToString())
+                        Assert.Equal({"Roof"}, exterior.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode).Select(Function(n) n.GetValue(0).ToString()).ToArray())
+                        Invoke(f, "NodeChanged", exterior.Nodes(0))
+                        Dim t = CType(Member(f, "mDTSource"), DataTable)
+                        Assert.Equal({"Roof Type|string", "Roof Year|integer"}, t.Rows.Cast(Of DataRow).Select(Function(r) r("Attribute") & "|" & r("DataType")).ToArray())
+                    End Using
+                End Sub)
+    End Sub
+
     ' Groups: the group settings form offers the stored plural names for homes and, for the
     ' group's plural, its singulars, with the group's own selected (frmChangeGroupSettings).
     <Fact>
