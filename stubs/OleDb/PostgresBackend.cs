@@ -46,17 +46,28 @@ namespace System.Data.OleDb
 
         /// <summary>A procedure that fills several tables (a stored procedure with several result
         /// sets) hands back one row per table: the name of a cursor (declared WITH HOLD) over its
-        /// rows; the reader then gives those cursors' rows as its result sets, in that order.</summary>
+        /// rows; the reader then gives those cursors' rows as its result sets, in that order.
+        /// A command with output parameters (a stored procedure filling a DataSet) has its
+        /// rows read ahead, so that the outputs are set from the first row as the fill begins.</summary>
         public override DbDataReader ExecuteReader(OleDbCommand command, CommandBehavior behavior)
         {
-            var cmd = Build(command, out _);
+            var cmd = Build(command, out var outputs);
             behavior &= ~(CommandBehavior.CloseConnection | CommandBehavior.SequentialAccess);
             var r = cmd.ExecuteReader(behavior);
-            if (r.FieldCount != 1 || r.GetDataTypeName(0) != "refcursor") return r;
-            var cursors = new List<string>();
-            using (r) while (r.Read()) cursors.Add("FETCH ALL FROM \"" + r.GetString(0).Replace("\"", "\"\"") + "\"");
-            if (cursors.Count == 0) cursors.Add("SELECT NULL WHERE false");
-            return new NpgsqlCommand(string.Join("; ", cursors), _cn) { Transaction = cmd.Transaction }.ExecuteReader(behavior);
+            if (r.FieldCount == 1 && r.GetDataTypeName(0) == "refcursor")
+            {
+                var cursors = new List<string>();
+                using (r) while (r.Read()) cursors.Add("FETCH ALL FROM \"" + r.GetString(0).Replace("\"", "\"\"") + "\"");
+                if (cursors.Count == 0) cursors.Add("SELECT NULL WHERE false");
+                r = new NpgsqlCommand(string.Join("; ", cursors), _cn) { Transaction = cmd.Transaction }.ExecuteReader(behavior);
+            }
+            if (outputs.Count == 0) return r;
+            var tables = new List<DataTable>();
+            using (r)
+                while (!r.IsClosed) { var t = new DataTable(); t.Load(r); tables.Add(t); }
+            using (var first = new DataTableReader(tables[0]))
+                if (first.Read()) AssignOutputs(first, outputs);
+            return new DataTableReader(tables.ToArray());
         }
 
         public override int ExecuteNonQuery(OleDbCommand command)
@@ -108,8 +119,7 @@ namespace System.Data.OleDb
             if (c.CommandType == CommandType.StoredProcedure)
             {
                 cmd.CommandText = TSqlToPostgres.ProcedureCall(c.CommandText.Trim(), inputs.Select((p, i) => "@p" + i).ToArray(), ProcedureExists);
-                if (cmd.CommandText != TSqlToPostgres.EmptyResult)
-                    for (int i = 0; i < inputs.Count; i++) cmd.Parameters.Add(ToNpgsql("p" + i, inputs[i]));
+                for (int i = 0; i < inputs.Count; i++) cmd.Parameters.Add(ToNpgsql("p" + i, inputs[i]));
                 return cmd;
             }
             int marks = 0;
