@@ -817,7 +817,7 @@ LANGUAGE sql STABLE AS $$
     FROM LinkContactToUnitAccount l JOIN Contacts c ON c.ContactID = l.ContactID AND NOT c.IsDeleted
     WHERE l.UnitAccountID = $1 AND NOT l.IsDeleted AND COALESCE(c.FirstName2, c.LastName2, '') <> ''
     UNION ALL
-    SELECT f.ContactID, 3, f.FamilyMemberID, trim(COALESCE(f.FirstName, '') || ' ' || COALESCE(f.LastName, ''))::varchar
+    SELECT f.ContactID, 3, f.FamilyMemberID, f.Name::varchar
     FROM LinkContactToUnitAccount l JOIN FamilyMembers f ON f.ContactID = l.ContactID AND NOT f.IsDeleted
     WHERE l.UnitAccountID = $1 AND NOT l.IsDeleted) n
   ORDER BY 1, 2, 3

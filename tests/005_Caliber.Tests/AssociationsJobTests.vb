@@ -131,7 +131,8 @@ Public Class AssociationsJobTests
         Exec("DELETE FROM ApplicantLinks; DELETE FROM Applicants; DELETE FROM ApplicantStatuses;" &
              "INSERT INTO ApplicantStatuses (ID, StatusText, IsDefault) VALUES (1, 'Pending', true);" &
              "INSERT INTO Applicants (ApplicantID, FirstName1, LastName1, DisplayName, Email1, CurrentRent, Smoker) VALUES (7, 'Rita', 'Moreno', 'Rita Moreno', 'rita@example.com', 1250, true)")
-        Exec("SELECT AddApplicantLink(7, 1, 1, 2, 1, 1)")
+        Exec("INSERT INTO Applicants (ApplicantID, FirstName1, LastName1, DisplayName) VALUES (8, 'Other', 'Applicant', 'Other Applicant')")
+        Exec("SELECT AddApplicantLink(7, 1, 1, 2, 1, 1); SELECT AddApplicantLink(8, 2, 2, 5, 1, 1)")
         Dim app As Common_Objects.Applicant = Nothing
         Sta.Run(Sub()
                     Dim f = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(Caliber.frmRentalApplication)), Caliber.frmRentalApplication)
@@ -141,19 +142,23 @@ Public Class AssociationsJobTests
         Assert.Equal("Rita|Moreno|rita@example.com|1250.00|True", app.FirstName1 & "|" & app.LastName1 & "|" & app.Email1 & "|" & CDec(app.CurrentRent).ToString("0.00", Globalization.CultureInfo.InvariantCulture) & "|" & app.Smoker)
         Dim ds As New DataSet, er As String = ""
         Assert.True(mDB.Data.SelectFill("EXEC LoadApplicants_Toolbox 1, 0, 0", "Appl", ds, er), er)
+        Assert.Equal(1, ds.Tables("Appl").Rows.Count)
         Assert.Equal("7|Rita Moreno|Pending|14 Willow Ln", String.Join("|", ds.Tables("Appl").Rows(0)("ApplicantID"), ds.Tables("Appl").Rows(0)("Applicant"), ds.Tables("Appl").Rows(0)("Status"), ds.Tables("Appl").Rows(0)("Unit")))
     End Sub
 
     ' Contacts: the group's contact list shows each current account's contacts with their home
-    ' and kind (frmContactList).
+    ' and kind, a renting occupant as renter (frmContactList).
     <Fact>
     Public Sub GroupContactList_ShowsTheGroupsContactsWithTheirHomes()
+        Exec("DELETE FROM LinkContactToUnitAccount WHERE ContactID >= 101; DELETE FROM Contacts WHERE ContactID >= 101;" &
+             "INSERT INTO Contacts (ContactID, FirstName1, LastName1, DisplayName) VALUES (101, 'Rosa', 'Diaz', 'Rosa Diaz'), (102, 'Old', 'Owner', 'Old Owner');" &
+             "INSERT INTO LinkContactToUnitAccount (ContactID, UnitAccountID, IsOccupant, IsRenter) VALUES (101, 2, true, true)")
         Sta.Run(Sub()
                     Using f As New Caliber.frmContactList()
                         GetType(Caliber.frmContactList).GetField("GroupID", Any).SetValue(f, 1)
                         Invoke(f, "LoadContacts")
                         Dim t = CType(Member(f, "mContactSource"), DataTable)
-                        Assert.Equal({"Tom Baker|16 Willow Ln|Owner", "James Carter|12 Willow Ln|Owner", "Ana Silva|14 Willow Ln|Owner"},
+                        Assert.Equal({"Tom Baker|16 Willow Ln|Owner", "James Carter|12 Willow Ln|Owner", "Rosa Diaz|14 Willow Ln|Renter", "Ana Silva|14 Willow Ln|Owner"},
                                      t.Rows.Cast(Of DataRow).Select(Function(r) r("First Name") & " " & r("Last Name") & "|" & r("Address") & "|" & r("Type")).ToArray())
                     End Using
                 End Sub)
@@ -207,6 +212,40 @@ Public Class AssociationsJobTests
                         Assert.Equal({"Master Policy|Cascade Mutual|GL-100|General Liability"}, grid.AllRows.Select(Function(r) CType(r.Tag, Common_Objects.Insurance)).Select(Function(i) i.Name & "|" & i.InsuranceCompany & "|" & i.PolicyNumber & "|" & i.InsuranceType).ToArray())
                     End Using
                 End Sub)
+    End Sub
+
+    ' Group settings: a plural stored without singulars offers only '<Add New>', and nothing is
+    ' selected for the group (the add prompt is not opened unasked).
+    <Fact>
+    Public Sub GroupSettings_APluralWithoutSingulars_SelectsNone()
+        Exec("DELETE FROM UnitNames; INSERT INTO UnitNames (UnitNamePlural, UnitNameSingular) VALUES ('Estates', NULL), ('Lots', 'Lot')")
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmChangeGroupSettings()
+                        f.LoadForm(New Caliber.ucGroup.GroupSettings() With {.Plural = "Estates", .Singular = "", .UseSMTP = False, .UseGPS = False, .TrackGPS = False}, False)
+                        Dim singular = CType(Member(f, "cboUnitNamesSingular"), ControlsLib.BMComboBox)
+                        Assert.Equal({"<Add New>"}, singular.Items.Cast(Of Object).Select(Function(o) o.ToString()).ToArray())
+                        Assert.Null(singular.SelectedItem)
+                    End Using
+                End Sub)
+    End Sub
+
+    ' Vehicle detail: the primary user is chosen from each person of the account's contacts; a
+    ' second person without a last name of their own takes the first's.
+    <Fact>
+    Public Sub VehicleDetail_OffersEachPersonOfTheAccountsContacts()
+        Exec("DELETE FROM LinkContactToUnitAccount WHERE ContactID >= 101; UPDATE Contacts SET FirstName2 = 'Luis', LastName2 = NULL WHERE ContactID = 2")
+        Try
+            Sta.Run(Sub()
+                        Using f As New Caliber.frmVehicleDetail(New Common_Objects.UnitAccount() With {.ID = 2})
+                            Invoke(f, "LoadPrimaryUsers")
+                            Dim users = CType(Member(f, "cboPrimaryUsers"), Object)
+                            Dim items = CType(users.GetType().GetProperty("Items").GetValue(users), IEnumerable).Cast(Of Common_Objects.VehiclePrimaryUser)().ToArray()
+                            Assert.Equal({"Ana Silva|1", "Luis Silva|2"}, items.Select(Function(u) u.Name & "|" & u.NameOption).ToArray())
+                        End Using
+                    End Sub)
+        Finally
+            Exec("UPDATE Contacts SET FirstName2 = NULL WHERE ContactID = 2")
+        End Try
     End Sub
 
 End Class
