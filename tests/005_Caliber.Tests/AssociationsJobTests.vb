@@ -90,6 +90,23 @@ Public Class AssociationsJobTests
                 End Sub)
     End Sub
 
+    ' Fact sheets: an association gets the default preferences of every fact sheet item it has
+    ' none for; those it has stay as they are (frmFactSheet).
+    <Fact>
+    Public Sub FactSheetDefaults_AddTheMissingItemPreferences_KeepingTheSetOnes()
+        Exec("DELETE FROM FactSheetItemClientPreferences; DELETE FROM FactSheetItems WHERE ID IN (71, 72, 73);" &
+             "INSERT INTO FactSheetItems (ID, Field, Dashboard, DashboardLevel, DisplayOrder, IsDeleted) VALUES (71, 'Units', true, 3, 1, false), (72, 'Year Built', false, 3, 2, false), (73, 'Old Item', false, 3, 3, true);" &
+             "INSERT INTO FactSheetItemClientPreferences (FactSheetItemID, ClientID, Show, ShowOnFactSheet, ShowOnDashboard, PrintOnFactSheet) VALUES (72, 1, false, false, false, false)")
+        Sta.Run(Sub()
+                    Dim f = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(Caliber.frmFactSheet)), Caliber.frmFactSheet)
+                    GC.SuppressFinalize(f)
+                    GetType(Caliber.frmFactSheet).GetMethod("LoadDefaultsForThisClient", Any).Invoke(f, {1})
+                End Sub)
+        Dim ds As New DataSet, er As String = ""
+        Assert.True(mDB.Data.SelectFill("SELECT FactSheetItemID || '|' || Show || '|' || ShowOnDashboard AS R FROM FactSheetItemClientPreferences WHERE ClientID = 1 AND FactSheetItemID IN (71, 72, 73) ORDER BY FactSheetItemID", "R", ds, er), er)
+        Assert.Equal({"71|true|true", "72|false|false"}, ds.Tables("R").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("R"))).ToArray())
+    End Sub
+
     ' Groups: the group settings form offers the stored plural names for homes and, for the
     ' group's plural, its singulars, with the group's own selected (frmChangeGroupSettings).
     <Fact>
@@ -162,6 +179,35 @@ Public Class AssociationsJobTests
                                      t.Rows.Cast(Of DataRow).Select(Function(r) r("First Name") & " " & r("Last Name") & "|" & r("Address") & "|" & r("Type")).ToArray())
                     End Using
                 End Sub)
+    End Sub
+
+    ' Contact groups: the portal features checked for a group are saved with it and checked again
+    ' when the group is chosen (frmManageClientContactGroups).
+    <Fact>
+    Public Sub ContactGroupFeatures_AreSavedAndReadBackWithTheGroup()
+        Exec("DELETE FROM ClientContactGroupFeatureLinks; DELETE FROM ContactGroups WHERE GroupID = 55;" &
+             "INSERT INTO ContactGroups (GroupID, ClientID, GroupName) VALUES (55, 1, 'Board of Directors')")
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmManageClientContactGroups(1)
+                        Dim list = CType(Member(f, "lstMain"), ControlsLib.TGListBox)
+                        Dim features = CType(Member(f, "clstFeatures"), ControlsLib.TGCheckedListBox)
+                        CType(Member(f, "btnSave"), Control).Enabled = False
+                        Dim item As New Common_Objects.ListItem("Board of Directors", 55)
+                        list.Items.Add(item)
+                        list.SelectedItem = item
+                        features.SetItemChecked(0, True)
+                        features.SetItemChecked(2, True)
+                        Assert.True(CBool(GetType(Caliber.frmManageClientContactGroups).GetMethod("Save", Any).Invoke(f, Nothing)))
+                        For i As Integer = 0 To features.Items.Count - 1
+                            features.SetItemChecked(i, False)
+                        Next
+                        Invoke(f, "LoadFeatures")
+                        Assert.Equal({"Compliance", "Architectural"}, Enumerable.Range(0, features.Items.Count).Where(Function(i) features.GetItemChecked(i)).Select(Function(i) features.Items(i).ToString()).ToArray())
+                    End Using
+                End Sub)
+        Dim n As Integer
+        Assert.True(mDB.Data.SelectScalarInteger("SELECT count(*) FROM ClientContactGroupFeatureLinks WHERE ContactGroupID = 55", n))
+        Assert.Equal(2, n)
     End Sub
 
     ' Vehicles: an account's vehicles listed on its vehicles tab (frmVehicles), the deleted left out.
