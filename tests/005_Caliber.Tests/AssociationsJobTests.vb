@@ -125,6 +125,24 @@ Public Class AssociationsJobTests
                 End Sub)
     End Sub
 
+    ' Plat map: the areas drawn on the group's plat that no record is bound to are loaded by kind
+    ' for binding (frmDXPlatMapper).
+    <Fact>
+    Public Sub PlatMapper_LoadsTheGroupsUnboundAreasByKind()
+        Exec("DELETE FROM PlatMappings; INSERT INTO PlatMappings (GroupID, ItemType, RefID, PolyData) VALUES" &
+             " (1, 0, 0, '10,10|40,10|40,40'), (1, 1, 0, '50,50|60,50|60,60'), (1, 0, 2, '70,70|80,70|80,80'), (2, 0, 0, '1,1|2,1|2,2')")
+        Caliber.Globals.gCore.SetCurrentGroup(New Common_Objects.Group(1))
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmDXPlatMapper()
+                        Invoke(f, "LoadUnboundMappings")
+                        Assert.Equal(1, CType(Member(f, "arUnboundUnits"), ArrayList).Count)
+                        Assert.Equal(1, CType(Member(f, "arUnboundCommonAreas"), ArrayList).Count)
+                        Assert.Empty(CType(Member(f, "arUnboundSubGroups"), ArrayList))
+                        Assert.True(f.HasMappings)
+                    End Using
+                End Sub)
+    End Sub
+
     ' Homes and owners: the association's owners of several homes, each with the number of
     ' accounts it holds (frmMultipleUnitOwners).
     <Fact>
