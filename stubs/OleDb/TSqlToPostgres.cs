@@ -6,7 +6,7 @@
 //   [Name] -> "name" (the schema's names are unquoted, so lower case); N'x' -> 'x'; dbo.X -> X;
 //   WITH (NOLOCK) and (NOLOCK) -> dropped; GETDATE() -> LOCALTIMESTAMP; GETUTCDATE() -> UTC time;
 //   ISNULL(a, b) -> tsql_isnull(a, b) (db/schema.sql; COALESCE that also takes a bit and 1/0);
-//   LEN( -> length(; @@IDENTITY and SCOPE_IDENTITY() -> lastval(); CONVERT(type, x[, style]) ->
+//   LEN( -> length(; SET XACT_ABORT/NOCOUNT ON|OFF -> dropped; @@IDENTITY and SCOPE_IDENTITY() -> lastval(); CONVERT(type, x[, style]) ->
 //   CAST(x AS type) (a date style to text through to_char); SELECT [DISTINCT] TOP n ... -> SELECT ... LIMIT n;
 //   EXEC name a, @p = b -> SELECT * FROM name(a, p => b), also a text that starts with a bare
 //   procedure name. A procedure that the database does not hold fails the call as SQL Server does
@@ -194,6 +194,10 @@ namespace System.Data.OleDb
                 else if (x.Kind == K.Var && x.Text.Equals("@@IDENTITY", StringComparison.OrdinalIgnoreCase)) t[i] = new Tok(K.Word, "lastval()");
                 else if (Call(t, i, "ISNULL")) t[i] = new Tok(K.Word, "tsql_isnull");
                 else if (Call(t, i, "LEN")) t[i] = new Tok(K.Word, "length");
+                else if (x.Is("SET") && n < t.Count && (t[n].Is("XACT_ABORT") || t[n].Is("NOCOUNT")) && Next(t, n + 1) < t.Count && (t[Next(t, n + 1)].Is("ON") || t[Next(t, n + 1)].Is("OFF")))
+                {
+                    t.RemoveRange(i, Next(t, n + 1) - i + 1); i--;
+                }
             }
         }
 

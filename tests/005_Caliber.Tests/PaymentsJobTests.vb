@@ -40,22 +40,21 @@ Public Class PaymentsJobTests
     ' picker of the same client and bank account, with the bank account's name.
     <Fact>
     Public Sub DepositRegister_OpenedFromThePicker_IsListedOpenForItsClientAndBankAccount()
-        Exec("DELETE FROM DepositItems; DELETE FROM Deposits; DELETE FROM Accounts WHERE AccountID = 901; " &
-             "INSERT INTO Accounts (AccountID, ClientID, AccountName) VALUES (901, 1, 'Operating Checking')")
+        Exec("DELETE FROM DepositItems; DELETE FROM Deposits")
         Dim newID As Integer = 0
         Sta.Run(Sub()
-                    Using f As New Caliber.frmSelectOpenDepositRegister(1, 901, 0)
+                    Using f As New Caliber.frmSelectOpenDepositRegister(1, 1, 0)
                         Invoke(f, "btnNew_Click")
                         Assert.Equal(DialogResult.OK, f.DialogResult)
                         newID = f.DepositID
                     End Using
-                    Using f As New Caliber.frmSelectOpenDepositRegister(1, 901, 0)
+                    Using f As New Caliber.frmSelectOpenDepositRegister(1, 1, 0)
                         Invoke(f, "LoadOpenDeposits")
                         Dim grid = CType(GetType(Caliber.frmSelectOpenDepositRegister).GetField("_dgMain", Any).GetValue(f), ControlsLib.DJDataGridView)
                         Dim dep = Assert.IsType(Of Common_Objects.Deposit)(Assert.Single(grid.AllRows).Tag)
                         Assert.Equal(newID, dep.DepositID)
                         Assert.True(dep.IsOpen)
-                        Assert.Equal("Willow Creek HOA|Operating Checking", dep.ClientName & "|" & dep.AccountName)
+                        Assert.Equal("Willow Creek HOA|Operating Cash", dep.ClientName & "|" & dep.AccountName)
                     End Using
                 End Sub)
         Assert.True(newID > 0)
@@ -98,6 +97,27 @@ Public Class PaymentsJobTests
                         Assert.Equal("Accounts 30 days late receive a reminder.", CType(GetType(Caliber.frmCollectionPolicy).GetField("_TextBox1", Any).GetValue(f), Control).Text)
                     End Using
                 End Sub)
+    End Sub
+
+    ' Interest: an interest process saved by its class and loaded again is run over the client's
+    ' assessments: 18% a year on each unpaid assessment from its date, and on an assessment paid in
+    ' part, on what stays owed after the payment's date.
+    <Fact>
+    Public Sub InterestProcess_SavedAndLoaded_ChargesInterestOnTheOpenAssessments()
+        Exec("DELETE FROM AppliedPayments; DELETE FROM AppliedInterest; DELETE FROM InterestProcess_PostingCodes; DELETE FROM InterestProcesses; " &
+             "INSERT INTO AppliedPayments (ARTransChargeID, ARTransPaymentID, Amount, PostingDate, ApplicationType) VALUES (2, 5, 100, '2026-01-15', 0)")
+        Dim ip As New Delinquency.InterestProcess() With {.ClientID = 1, .Name = "Past-due interest", .Percentage = 18D, .Interval = AlmeVo.Enums.InterestIntervals.Annually,
+                                                          .DaysLate = 30, .InterestPostingCodeID1 = 2, .AppliedPostingCodes = New ArrayList From {1}}
+        Dim er As String = ""
+        Assert.True(ip.Save(True, er), er)
+
+        Dim loaded As New Delinquency.InterestProcess(ip.InterestProcessID)
+        Assert.Equal({1}, loaded.AppliedPostingCodes.Cast(Of Integer)().ToArray())
+        Dim ds As New DataSet
+        Assert.True(New Caliber.DelinquencyProcessing(SharedObjects.Globals.gUsr).RunInterestProcess(New ArrayList From {loaded}, ds, New Date(2026, 3, 2), True, New Date(2000, 1, 1),
+                                                                                                    True, False, Nothing, New List(Of Integer) From {1}, er), er)
+        Assert.Equal({"WCH-0001|4.43|2", "WCH-0002|1.47|2", "WCH-0003|4.43|2"},
+                     ds.Tables("Interest").Rows.Cast(Of DataRow).Select(Function(r) r("AccountNumber") & "|" & CDec(r("Amount")).ToString("0.00") & "|" & r("PostingCodeID")).OrderBy(Function(x) x).ToArray())
     End Sub
 
 End Class
