@@ -4,7 +4,8 @@
 TRUNCATE APApprovals, LinkGLTransactionToInvoice, RecurringInvoiceCategories, InsuranceTypes, CDReports, PaymentWorkflowDefinitions,
          OtherPayees, ApprovalOverrides, AcctTerms, VendorInsurance, Payments, LinkInvoiceToPayment, AppliedPaymentsAP, Recurrence,
          InvoiceRecurrence, VendorCreditMemos, VendorCreditApplications, VendorContacts, Vendor1099, VendorActivityTypes,
-         LinkVendorToActivityType RESTART IDENTITY;
+         LinkVendorToActivityType, APLog, CDSettings, CDPaymentLinks, PaymentImages, NoteCategories, BankAccountRequests, APProcesses,
+         APClientLinks, ProcessStages, AdvancedSetups, APAdditionalOptions, InvoiceActions RESTART IDENTITY;
 
 INSERT INTO AcctTerms (AcctTerm, Days, IsDefault) VALUES ('Due on receipt', 0, false), ('Net 15', 15, false), ('Net 30', 30, true);
 INSERT INTO RecurringInvoiceCategories (Category) VALUES ('Utilities'), ('Landscaping'), ('Insurance');

@@ -133,6 +133,34 @@ Public Class PayablesInvoiceJobTests
         Dim row As DataRow = ds.Tables("Inv").Rows.Cast(Of DataRow).Single(Function(r) CInt(r("InvoiceID")) = inv.InvoiceID)
         Assert.Equal("Willow Creek HOA|Greenway Landscaping|Landscaping|345.5", row("ClientName") & "|" & row("Payee") & "|" & row("Category") & "|" & CDec(row("InvoiceTotal")).ToString("0.##"))
     End Sub
+    <Fact>
+    Public Sub VoidingACashInvoice_MarksItVoided_FreesItsVendorCredits_AndIsDoneOnce()
+        Dim inv As Invoice = NewInvoice("PJ-600")
+        Dim er As String = ""
+        Assert.True(inv.Save(er), er)
+        Dim d As CaliberData.Data = mDB.Data
+        Dim memo As New VendorCreditMemo(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.ClientID = 1, .PayeeType = AlmeVo.Enums.ObjectTypes.Vendor, .PayeeID = 1, .Amount = 20D, .EntryDate = New Date(2026, 3, 1)}
+        Assert.True(memo.Save(er), er)
+        Dim line As InvoiceLineItem = inv.LineItems.Cast(Of InvoiceLineItem).First()
+        Assert.True(New VendorCreditApplication(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.CreditMemoID = memo.ID, .InvoiceID = inv.InvoiceID, .LineItemID = line.LineItemID, .AppliedAmount = 20D}.Save(er), er)
+
+        Assert.True(inv.Void(New Date(2026, 3, 15), "Entered twice", er), er)
+        Dim back As Invoice = Reload(inv.InvoiceID)
+        Assert.True(back.Voided)
+        ' The credit the voided invoice used is open again.
+        Dim ds As New DataSet
+        Dim p As OleDb.OleDbParameter() = {AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 1, "@ClientID", ParameterDirection.Input, 0),
+            AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 1, "@PayeeID", ParameterDirection.Input, 0),
+            AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, AlmeVo.Enums.ObjectTypes.Vendor, "@PayeeType", ParameterDirection.Input, 0)}
+        Assert.True(d.ExecuteSPFill("[LoadSpecificVendorInvoiceCredits]", p, "Credits", ds, er), er)
+        Assert.Equal(20D, CDec(ds.Tables("Credits").Rows.Cast(Of DataRow).Single(Function(r) CInt(r("VendorCreditID")) = memo.ID)("OpenBalance")))
+
+        ' A voided invoice is voided once: a second void returns at once, so the log holds one void.
+        Assert.True(back.Void(New Date(2026, 4, 1), "Again", er), er)
+        Dim n As Long = 0
+        Assert.True(d.SelectScalarInteger("SELECT count(*) FROM APLog WHERE Action = 'Void' AND RefID = " & inv.InvoiceID, n, er), er)
+        Assert.Equal(1, n)
+    End Sub
 End Class
 
 ' Vendors (vendor management, add vendor): a vendor saved through the program's Vendor class with its
