@@ -198,6 +198,32 @@ Public Class PayablesVendorJobTests
         Dim a As VendorAssignment = back.Assignments.Cast(Of VendorAssignment).Single()
         Assert.Equal("2|Assigned", a.ItemID & "|" & a.AssignState.ToString())
     End Sub
+
+    ' 1099s: an adjustment of a vendor's 1099 amount at an association, saved and listed back with the vendor;
+    ' a deleted one drops out.
+    <Fact>
+    Public Sub A1099Adjustment_IsListedWithTheVendor_UntilDeleted()
+        Dim d As CaliberData.Data = mDB.Data
+        Dim adj As New Vendor1099(d.ConnectionString, d.URL, d.ConnectionType, 1)
+        adj.VendorID = 2
+        adj.ClientID = 2
+        adj.Amount = 125D
+        adj.PostingDate = New Date(2026, 12, 31)
+        adj.Description = "Paid outside AP"
+        Dim er As String = ""
+        Assert.True(adj.Save(er), er)
+
+        Dim ds As New DataSet
+        Assert.True(d.SelectFill("EXEC LoadVendor 2", "V", ds, er), er)
+        Dim v As New Vendor(ds.Tables("V").Rows(0), d.ConnectionString, d.URL, d.ConnectionType, 1)
+        Dim back As Vendor1099 = v.Vendor1099s.Single()
+        Assert.Equal("Harbor View Rentals|125|Paid outside AP", back.ClientName & "|" & back.Amount.ToString("0.##") & "|" & back.Description)
+
+        back.IsDeleted = True
+        Assert.True(back.Save(er), er)
+        v.LoadVendor1099s(er)
+        Assert.Empty(v.Vendor1099s.Where(Function(x) x.Description = "Paid outside AP"))
+    End Sub
 End Class
 
 ' Vendor credits: a credit saved through the program's VendorCreditMemo, partly applied to an invoice
