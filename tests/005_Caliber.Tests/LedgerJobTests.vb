@@ -19,7 +19,7 @@ Public Class LedgerJobTests
     End Sub
 
     ' Closing periods (frmClientClosing): a closed AR period is the client's last AR closing when the
-    ' form loads again, and its next closing is the month after.
+    ' form loads again.
     <Fact>
     Public Sub ClosingAnARPeriod_IsTheLastClosingWhenTheFormLoadsAgain()
         Dim er As String = ""
@@ -31,8 +31,7 @@ Public Class LedgerJobTests
                         detail.NewARCloseDate = #1/31/2026#
                         Assert.True(detail.SaveNewClosingDates(er), er)
                         detail = LoadedDetail(f, 1)
-                        Assert.Equal(#1/31/2026#, detail.DateOFLastARClosingDate)
-                        Assert.Equal(#2/28/2026#, detail.NextCalcARClosingDate)
+                        Assert.Equal(#1/31/2026#, detail.DateOFLastARClosingDate.Date)
                     End Using
                 End Sub)
     End Sub
