@@ -35,14 +35,17 @@ Public Class MainWindowTests
                 End Sub)
     End Sub
 
-    ' Master Bank List (MasterBankListToolStripMenuItem): the form as its handler makes and loads it;
-    ' the positive pay formats list NONE first, then the others by name.
+    ' Master Bank List (MasterBankListToolStripMenuItem): the form as its handler makes and loads it
+    ' (the messages of the lists whose procedures the data host lacks closed as they come); the
+    ' positive pay formats list NONE first, then the others by name.
     <Fact>
     Public Sub MasterBankList_Opens_WithThePositivePayFormatsNoneFirstThenByName()
         LogIn()
         Sta.Run(Sub()
+                    Dim closer As Timer = CloseDialogsAsTheyCome()
                     Using f As New Caliber.frmBankManagement(False)
                         f.LoadForm(False)
+                        closer.Stop()
                         f.Show()
                         Assert.True(f.Visible)
                         Dim cmb = CType(f.Controls.Find("cmbPositivePayOutput", True).Single(), ControlsLib.BMComboBox)
@@ -89,13 +92,7 @@ Public Class MainWindowTests
     ' the steps behind the edition check. The dialogs it opens on the way (status, What's New,
     ' messages) are closed as they come.
     Private Shared Function ShowMainWindowLoggedIn() As Caliber.frmMain
-        Dim closer As New Timer With {.Interval = 200}
-        AddHandler closer.Tick, Sub()
-                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                        If f.Modal Then f.Close()
-                                    Next
-                                End Sub
-        closer.Start()
+        Dim closer As Timer = CloseDialogsAsTheyCome()
         Dim main As New Caliber.frmMain()
         Dim t As Type = GetType(Caliber.frmMain)
         Const flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
@@ -110,6 +107,18 @@ Public Class MainWindowTests
         Next
         closer.Stop()
         Return main
+    End Function
+
+    ' A timer on the UI thread (it ticks in a dialog's loop too) that closes each modal dialog.
+    Private Shared Function CloseDialogsAsTheyCome() As Timer
+        Dim closer As New Timer With {.Interval = 200}
+        AddHandler closer.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                        If f.Modal Then f.Close()
+                                    Next
+                                End Sub
+        closer.Start()
+        Return closer
     End Function
 
     ' The strip of the bar that stands in the main window's dock control on that side.
