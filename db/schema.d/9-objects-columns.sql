@@ -329,7 +329,6 @@ ALTER TABLE PostingCodes ADD COLUMN IF NOT EXISTS PaymentGateway boolean;
 ALTER TABLE PostingCodes ADD COLUMN IF NOT EXISTS AvoidApTransactions boolean;
 ALTER TABLE PostingCodes ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 CREATE TABLE IF NOT EXISTS CostCenters (CostCenterID serial PRIMARY KEY);
-ALTER TABLE CostCenters ADD COLUMN IF NOT EXISTS Name varchar;
 ALTER TABLE CostCenters ADD COLUMN IF NOT EXISTS ClientID integer;
 ALTER TABLE CostCenters ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 CREATE TABLE IF NOT EXISTS Banks (BankID serial PRIMARY KEY);
@@ -451,8 +450,8 @@ ALTER TABLE ACHDefinitions ADD COLUMN IF NOT EXISTS IsActive boolean;
 ALTER TABLE ACHDefinitions ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
 CREATE TABLE IF NOT EXISTS ACHPaymentPlans (ACHPaymentPlanID serial PRIMARY KEY);
-ALTER TABLE ACHPaymentPlans ADD COLUMN IF NOT EXISTS UnitAccountID integer;
 ALTER TABLE ACHPaymentPlans ADD COLUMN IF NOT EXISTS ACHDefinitionID integer;
+ALTER TABLE ACHPaymentPlans ADD COLUMN IF NOT EXISTS UnitAccountID integer;
 ALTER TABLE ACHPaymentPlans ADD COLUMN IF NOT EXISTS Name varchar;
 ALTER TABLE ACHPaymentPlans ADD COLUMN IF NOT EXISTS IsManual boolean;
 ALTER TABLE ACHPaymentPlans ADD COLUMN IF NOT EXISTS IsActive boolean;
@@ -977,3 +976,189 @@ ALTER TABLE Violations ADD COLUMN IF NOT EXISTS AutoFines boolean;
 ALTER TABLE Violations ADD COLUMN IF NOT EXISTS AutoFineStartDate timestamp;
 ALTER TABLE Violations ADD COLUMN IF NOT EXISTS MonitoredReasonID integer;
 ALTER TABLE Violations ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+-- Clients.AccountNumbersRun is a bit the program reads as a Boolean (Client, the lockbox files) and
+-- GenerateAccountNumbers sets: held as boolean, false until the numbers are generated.
+DO $$
+BEGIN
+  IF (SELECT data_type FROM information_schema.columns WHERE table_schema = current_schema() AND table_name = 'clients' AND column_name = 'accountnumbersrun') <> 'boolean' THEN
+    DROP VIEW IF EXISTS ClientDetail CASCADE; -- db/procedures/objects.sql makes it again
+    ALTER TABLE Clients ALTER COLUMN AccountNumbersRun TYPE boolean USING lower(coalesce(AccountNumbersRun::text, '')) IN ('1', 'true', 'yes');
+  END IF;
+END $$;
+ALTER TABLE Clients ALTER COLUMN AccountNumbersRun SET DEFAULT false;
+UPDATE Clients SET AccountNumbersRun = false WHERE AccountNumbersRun IS NULL;
+ALTER TABLE Clients ALTER COLUMN AccountNumbersRun SET NOT NULL;
+ALTER TABLE AppliedPayments ADD COLUMN IF NOT EXISTS PartialCreditReversal boolean NOT NULL DEFAULT false;
+
+-- The phones objects keep (Phone: SavePhone, LoadPhones).
+CREATE TABLE IF NOT EXISTS Phones (PhoneID serial PRIMARY KEY);
+ALTER TABLE Phones ADD COLUMN IF NOT EXISTS RefType integer;
+ALTER TABLE Phones ADD COLUMN IF NOT EXISTS RefID integer;
+ALTER TABLE Phones ADD COLUMN IF NOT EXISTS PhoneType integer;
+ALTER TABLE Phones ADD COLUMN IF NOT EXISTS AreaCode varchar;
+ALTER TABLE Phones ADD COLUMN IF NOT EXISTS Number varchar;
+ALTER TABLE Phones ADD COLUMN IF NOT EXISTS Extension varchar;
+ALTER TABLE Phones ADD COLUMN IF NOT EXISTS IsPrimary boolean;
+ALTER TABLE Phones ADD COLUMN IF NOT EXISTS IsSecondary boolean;
+ALTER TABLE Phones ADD COLUMN IF NOT EXISTS NameOption integer;
+ALTER TABLE Phones ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+ALTER TABLE LateFeeExceptions ADD COLUMN IF NOT EXISTS ExceptionType integer NOT NULL DEFAULT 0;
+CREATE TABLE IF NOT EXISTS ExceptionBRLinks (ExceptionID integer NOT NULL);
+ALTER TABLE ExceptionBRLinks ADD COLUMN IF NOT EXISTS BillingRecordID integer;
+
+CREATE TABLE IF NOT EXISTS AutoRecItems (ID serial PRIMARY KEY);
+ALTER TABLE AutoRecItems ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE AutoRecItems ADD COLUMN IF NOT EXISTS AccountID integer;
+ALTER TABLE AutoRecItems ADD COLUMN IF NOT EXISTS ItemType integer;
+ALTER TABLE AutoRecItems ADD COLUMN IF NOT EXISTS CheckNumber varchar;
+ALTER TABLE AutoRecItems ADD COLUMN IF NOT EXISTS CheckAmount numeric(19,4);
+ALTER TABLE AutoRecItems ADD COLUMN IF NOT EXISTS ClearedDate timestamp;
+ALTER TABLE AutoRecItems ADD COLUMN IF NOT EXISTS Description varchar;
+ALTER TABLE AutoRecItems ADD COLUMN IF NOT EXISTS RefNumber varchar;
+ALTER TABLE AutoRecItems ADD COLUMN IF NOT EXISTS TranCode varchar;
+ALTER TABLE AutoRecItems ADD COLUMN IF NOT EXISTS IsInterest boolean;
+ALTER TABLE AutoRecItems ADD COLUMN IF NOT EXISTS IsFee boolean;
+ALTER TABLE AutoRecItems ADD COLUMN IF NOT EXISTS EndDate timestamp;
+ALTER TABLE AutoRecItems ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+CREATE TABLE IF NOT EXISTS DirectoryListingOptions (OptionID serial PRIMARY KEY);
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS ListingObjectType integer;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS ClientContactGroupID integer;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS OptionID integer;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS Show boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS Name boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS NameFirstLast boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS PrimaryOwner boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS AllOtherOwners boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS PrimaryOccupant boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS AllOtherOccupants boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS FamilyMembers boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS ThirdParties boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS SplitSpouse boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS UnitAddress boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS UnitAddress1 boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS UnitAddress2 boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS UnitUnitNumber boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS UnitLotNumber boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS UnitCity boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS UnitState boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS UnitZipCode boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS UnitCountry boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS UnitAddressOneLine boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS MailingAddress boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS MailingAddress1 boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS MailingAddress2 boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS MailingUnitNumber boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS MailingLotNumber boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS MailingCity boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS MailingState boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS MailingZipCode boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS MailingCountry boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS MailingAddressOneLine boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS Phone boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS Email boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS Photo boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS Title boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS StartDate boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS EndDate boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS DateRange boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS ColumnOrder text;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS OrderBy text;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS OwnersCanView boolean;
+ALTER TABLE DirectoryListingOptions ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+CREATE TABLE IF NOT EXISTS MgmtCoSettings (MgmtCoID serial PRIMARY KEY);
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS CustomerID integer;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS Name varchar;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS Address1 varchar;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS Address2 varchar;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS City varchar;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS State varchar;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS ZipCode varchar;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS Country varchar;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS Phone varchar;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS Fax varchar;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS StatementFrequency integer;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS StatementDay integer;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS StatementLateDay integer;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS StatementLateFee numeric(19,4);
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS StatementLateFeePercentage numeric(19,4);
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS StatementLateFeeType integer;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS StatementZeroBalance boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS StatementACH boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS StatementDelinquent boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS StatementCombineTAccts boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS StatementGroupSubTotal boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS StatementNote text;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS ACHStatementNote text;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS AccountNumberSetting integer;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS AccountNumberUseDelimiter boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS AccountNumberUseSuffix boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS AccountNumberMinLength integer;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS PeriodClosingType integer;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS MaintenanceCompany boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS DefaultSalesTaxOnLabor boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS SalesTaxCode varchar;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS UsePaylease boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS PayleaseMgmtCoID varchar;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS EnableCentralDisbursing boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS PostingLimitDays integer;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS UseCaliberWeb2 boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS UseResaleDocs boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS APGLSettingID varchar;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS EnableThirdPartyVendorPayments boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS EnableDelinquencyInterest boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS TrackVendorInsurance boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS NoInsuranceIsExpired boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS UseWordPrintDialog boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS APAppendLongDesc boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS DoubleNames boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS UseRental boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS UseOfficialAddress boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS AbbreviateStub boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS AssignUsersBasedOnCostCenters boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS UseiColligoIntegration boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS iColligoAlwaysGenerateNewMatters boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS NSFFee numeric(19,4);
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS AutoFines boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS LogoLastChangeDate timestamp;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS PromptForVendorRating boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS Website text;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS BeneficialOwner varchar;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS EnableSendLetterOnClose boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS SendStatementsAllPrimary boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS IncludeQRCodeStatements boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS AllowVeltalixPayAutomation boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS AllowAvidPayAutomation boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS APAutomation_EnablePostToGL boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS APAutomation_PostToGLDate integer;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS APAutomation_EnableAPApproval boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS APAutomation_APApprovalDate integer;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS APAutomation_EnableManagerApproval boolean;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS APAutomation_ManagerApprovalDate integer;
+ALTER TABLE MgmtCoSettings ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+-- The AP automation dates of the company are APAutomationDate values (an Integer enum), as MgmtCo
+-- sends them to SaveMgmtCoSettings.
+DO $$
+DECLARE c text;
+BEGIN
+  FOREACH c IN ARRAY ARRAY['apautomation_posttogldate', 'apautomation_apapprovaldate', 'apautomation_managerapprovaldate'] LOOP
+    IF (SELECT data_type FROM information_schema.columns WHERE table_schema = current_schema() AND table_name = 'mgmtcosettings' AND column_name = c) <> 'integer' THEN
+      EXECUTE format('ALTER TABLE MgmtCoSettings ALTER COLUMN %I TYPE integer USING 0', c);
+    END IF;
+  END LOOP;
+END $$;
+ALTER TABLE UnitAccounts ADD COLUMN IF NOT EXISTS NextDuesAmount numeric(19,4) NOT NULL DEFAULT 0;
+ALTER TABLE AppliedInterest ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+CREATE TABLE IF NOT EXISTS Delinquencies (DelinquencyID serial PRIMARY KEY);
+ALTER TABLE Delinquencies ADD COLUMN IF NOT EXISTS ProcessID integer;
+ALTER TABLE Delinquencies ADD COLUMN IF NOT EXISTS StageID integer;
+ALTER TABLE Delinquencies ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+ALTER TABLE KBCategories ADD COLUMN IF NOT EXISTS Inactive boolean NOT NULL DEFAULT false;
+CREATE TABLE IF NOT EXISTS BillingRecords (BillingRecordID serial PRIMARY KEY);
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS Name varchar(100);
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
