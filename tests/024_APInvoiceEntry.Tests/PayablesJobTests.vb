@@ -271,3 +271,38 @@ Public Class PayablesVendorCreditJobTests
         Assert.Equal(50D, CDec(row("OpenBalance")))
     End Sub
 End Class
+
+' The invoice entry form (NewInvoiceEntryToolStripMenuItem, the invoice viewer's open): built as frmMain
+' builds it for an invoice of the sample book, it holds that invoice.
+Public Class PayablesInvoiceEntryFormTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Common_Objects.Globals.DT = mDB.Data
+        ' The part's Globals module is Friend; its DT is the connection the form uses.
+        GetType(AP___Invoice_Entry.frmInvoiceEntry).Assembly.GetType("AP___Invoice_Entry.Globals").GetProperty("DT").SetValue(Nothing, mDB.Data)
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+    End Sub
+
+    <Fact>
+    Public Sub OpeningASampleInvoice_HoldsIt()
+        Dim failure As Exception = Nothing
+        Dim t As New Threading.Thread(Sub()
+                                          Try
+                                              Using f As New AP___Invoice_Entry.frmInvoiceEntry(0, 0, 1, SharedObjects.Globals.gUsr, False, Nothing)
+                                                  Dim inv = CType(GetType(AP___Invoice_Entry.frmInvoiceEntry).GetField("curInvoice", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), Invoice)
+                                                  Assert.Equal("GL-1001|1|Willow Creek HOA|450", inv.InvoiceNumber & "|" & inv.PayeeID & "|" & inv.ClientName & "|" & inv.Amount.ToString("0.##"))
+                                              End Using
+                                          Catch ex As Exception
+                                              failure = ex
+                                          End Try
+                                      End Sub)
+        t.SetApartmentState(Threading.ApartmentState.STA)
+        t.Start()
+        t.Join()
+        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
+    End Sub
+End Class
