@@ -115,6 +115,13 @@ Public Class PayablesInvoiceJobTests
         Assert.True(checks(0) >= 1001)
         Assert.Equal(checks(0) + 1, checks(1))
         Assert.All(Reload(inv.InvoiceID).LineItems.Cast(Of InvoiceLineItem), Sub(l) Assert.Equal(0D, CDec(l.RemainingBalance)))
+
+        ' The payment viewer lists them for the account (the arguments as frmPaymentViewer sends them).
+        Dim ds As New DataSet
+        Assert.True(d.SelectFill("EXEC LoadAllPaymentsAP 1, 0, '20260301 00:00:00', '20260331 23:59:59', 0, 1, 0, 0, 1", "Payments", ds, er), er)
+        Dim listed = ds.Tables("Payments").Rows.Cast(Of DataRow).Select(Function(r) New Payment(r, d.ConnectionString, d.URL, d.ConnectionType, 1)).Where(Function(p) checks.Contains(p.CheckNumber)).ToList()
+        Assert.Equal({300D, 45.5D}, listed.OrderBy(Function(p) p.CheckNumber).Select(Function(p) p.Amount).ToArray())
+        Assert.Equal("77 Meadow Rd", listed(0).PayeeAddress.Address1)
     End Sub
     <Fact>
     Public Sub AMemorizedInvoice_IsListedByTheRecurringInvoicesFilter_WithItsCategory()
