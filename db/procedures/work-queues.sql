@@ -16,3 +16,72 @@ BEGIN
     INSERT INTO CCRs (ClientID, Code, Text, Comment, PageNumber, CreatedBy) VALUES ($2, $3, $4, $5, $6, $7) RETURNING CCRs.CCRID INTO NewID;
   END IF;
 END $$;
+
+-- frmNote.LoadNote: "EXEC LoadNote <NoteID>" -> the note with its author's and category's names.
+CREATE OR REPLACE FUNCTION LoadNote(p_NoteID integer)
+RETURNS TABLE (NoteID integer, RefType integer, RefID integer, Type integer, Note text, NoteDate timestamp,
+  InternalViewOnly boolean, BoardMembersOK boolean, AlertID integer, TaskID integer, CategoryID integer,
+  AuthorID integer, Author text, ModifiedByName varchar, Category varchar, DateCreated timestamp,
+  Recurring boolean, CreatedByName text)
+LANGUAGE sql STABLE AS $$
+  SELECT n.NoteID, n.RefType, n.RefID, n.Type, n.Note, n.NoteDate, n.InternalViewOnly, n.BoardMembersOK,
+         n.AlertID, n.TaskID, n.CategoryID, n.AuthorID, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')),
+         n.ModifiedByName, c.CategoryName::varchar, n.NoteDate, coalesce(n.Recurring, false),
+         trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, ''))
+  FROM Notes n
+  LEFT JOIN Employees e ON e.EmployeeID = n.AuthorID
+  LEFT JOIN NoteCategories c ON c.CategoryID = n.CategoryID
+  WHERE n.NoteID = $1 AND NOT n.IsDeleted
+$$;
+
+-- frmNote.LoadForm: "GetNoteInfo @NoteID" -> the client the note belongs to (through its client,
+-- unit or unit account) and a title (ClientID, TextInfo).
+CREATE OR REPLACE FUNCTION GetNoteInfo(p_NoteID integer)
+RETURNS TABLE (ClientID integer, TextInfo text)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(cl.ClientID, u.ClientID, ua.ClientID),
+         coalesce(cl.ClientName, '') ||
+         CASE WHEN ua.UnitAccountID IS NOT NULL THEN ' ' || coalesce(ua.AccountNumber, '')
+              WHEN u.UnitID IS NOT NULL THEN ' ' || coalesce(u.Address1, '') ELSE '' END
+  FROM Notes n
+  LEFT JOIN Units u ON n.RefType = 3 AND u.UnitID = n.RefID
+  LEFT JOIN UnitAccounts ua ON n.RefType = 13 AND ua.UnitAccountID = n.RefID
+  LEFT JOIN Clients cl ON cl.ClientID = CASE n.RefType WHEN 1 THEN n.RefID WHEN 3 THEN u.ClientID WHEN 13 THEN ua.ClientID END
+  WHERE n.NoteID = $1
+$$;
+
+-- frmAccountDocuments: "EXEC LoadAccountDocuments <UnitAccountID>" -> the documents of the account,
+-- of its unit and of their notes, each with its Source ("Unit", "Unit Account", "Unit Note", ...),
+-- Addendum and Recipient.
+CREATE OR REPLACE FUNCTION LoadAccountDocuments(p_UnitAccountID integer)
+RETURNS TABLE (Source text, Addendum text, Recipient text, DocumentID integer, ItemID integer, ItemType integer,
+  DocTitle varchar, UniqueName varchar, DocPath text, AddedBy varchar, Extension varchar, UploadDate timestamp,
+  DocType integer, DisplayOrder integer, DisplayOnWeb boolean)
+LANGUAGE sql STABLE AS $$
+  WITH refs AS (
+    SELECT 13 AS RefType, ua.UnitAccountID AS RefID, 'Unit Account'::text AS Src FROM UnitAccounts ua WHERE ua.UnitAccountID = $1
+    UNION ALL
+    SELECT 3, ua.UnitID, 'Unit' FROM UnitAccounts ua WHERE ua.UnitAccountID = $1 AND ua.UnitID IS NOT NULL
+  )
+  SELECT r.Src, ''::text, ''::text, d.DocumentID, d.ItemID, d.ItemType, d.DocTitle, d.UniqueName, d.DocPath, d.AddedBy,
+         d.Extension, d.UploadDate, d.DocType, d.DisplayOrder, d.DisplayOnWeb
+  FROM refs r JOIN Documents d ON d.ItemType = r.RefType AND d.ItemID = r.RefID AND NOT d.IsDeleted
+  UNION ALL
+  SELECT r.Src || ' Note', ''::text, ''::text, d.DocumentID, d.ItemID, d.ItemType, d.DocTitle, d.UniqueName, d.DocPath, d.AddedBy,
+         d.Extension, d.UploadDate, d.DocType, d.DisplayOrder, d.DisplayOnWeb
+  FROM refs r JOIN Notes n ON n.RefType = r.RefType AND n.RefID = r.RefID AND NOT n.IsDeleted
+  JOIN Documents d ON d.ItemType = 22 AND d.ItemID = n.NoteID AND NOT d.IsDeleted
+  ORDER BY 12 DESC, 4
+$$;
+
+-- frmDocuments.Save: "EXEC SaveWebDocRecord <DocID>, <ClientID>, <WebCategoryID>, 0" puts the document
+-- on the client's web portal in the category (a row of WebDocs, revived if it was withdrawn).
+CREATE OR REPLACE FUNCTION SaveWebDocRecord(p_DocID integer, p_ClientID integer, p_CategoryID integer, p_IsDeleted integer)
+RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE WebDocs w SET CategoryID = p_CategoryID, IsDeleted = (p_IsDeleted <> 0) WHERE w.DocID = p_DocID AND w.ClientID = p_ClientID;
+  IF NOT FOUND THEN
+    INSERT INTO WebDocs (DocID, ClientID, CategoryID, IsDeleted) VALUES (p_DocID, p_ClientID, p_CategoryID, p_IsDeleted <> 0);
+  END IF;
+END $$;
