@@ -85,3 +85,57 @@ BEGIN
     INSERT INTO WebDocs (DocID, ClientID, CategoryID, IsDeleted) VALUES (p_DocID, p_ClientID, p_CategoryID, p_IsDeleted <> 0);
   END IF;
 END $$;
+
+-- The maintenance, violation and architectural viewers' logs: "EXEC [GetViewerLogNotes] <RefType>, <RefID>,
+-- <ShowNonBoardOK>" -> the item's notes (Note, NoteDate), oldest first; without ShowNonBoardOK only
+-- those the board may see.
+CREATE OR REPLACE FUNCTION GetViewerLogNotes(p_RefType integer, p_RefID integer, p_ShowNonBoardOK boolean)
+RETURNS TABLE (NoteID integer, Note text, NoteDate timestamp, BoardMembersOK boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT n.NoteID, n.Note, n.NoteDate, n.BoardMembersOK FROM Notes n
+  WHERE n.RefType = $1 AND n.RefID = $2 AND NOT n.IsDeleted AND ($3 OR coalesce(n.BoardMembersOK, false))
+  ORDER BY n.NoteDate, n.NoteID
+$$;
+
+-- frmEmailAlert: "EXEC CopyNoteForThisRecipient <NoteID>, <RefID>, <RefType>, <CategoryID>, <NoteType>"
+-- copies the saved e-mail note, with its attached documents, onto another recipient.
+CREATE OR REPLACE FUNCTION CopyNoteForThisRecipient(p_NoteID integer, p_RefID integer, p_RefType integer, p_CategoryID integer, p_NoteType integer)
+RETURNS void
+LANGUAGE plpgsql AS $$
+DECLARE v_new integer := nextval(pg_get_serial_sequence('notes', 'noteid'));
+BEGIN
+  INSERT INTO Notes SELECT (jsonb_populate_record(NULL::Notes, to_jsonb(n) || jsonb_build_object('noteid', v_new, 'refid', p_RefID,
+    'reftype', p_RefType, 'categoryid', p_CategoryID, 'type', p_NoteType))).* FROM Notes n WHERE n.NoteID = p_NoteID;
+  IF NOT FOUND THEN RETURN; END IF;
+  INSERT INTO Documents SELECT (jsonb_populate_record(NULL::Documents, to_jsonb(d) || jsonb_build_object(
+    'documentid', nextval(pg_get_serial_sequence('documents', 'documentid')), 'itemid', v_new))).*
+  FROM Documents d WHERE d.ItemType = 22 AND d.ItemID = p_NoteID AND NOT d.IsDeleted;
+END $$;
+
+-- frmDXDocumentArchive / frmDocumentArchiveX: "EXEC IsArchivePathValid '<folder>'" -> whether the folder
+-- exists on the data server (read as a scalar).
+CREATE OR REPLACE FUNCTION IsArchivePathValid(p_Folder varchar)
+RETURNS TABLE (b boolean)
+LANGUAGE sql AS $$
+  SELECT coalesce((SELECT s.isdir FROM pg_stat_file($1, true) s), false)
+$$;
+
+-- frmDocumentManagementSettings: "EXEC DM_MoveFilesToNewRootFolder '<old root>', '<new root>'" points the
+-- documents kept under the old root folder at the new one.
+CREATE OR REPLACE FUNCTION DM_MoveFilesToNewRootFolder(p_OldRoot varchar, p_NewRoot varchar)
+RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Documents SET DocPath = $2 || substr(DocPath, length($1) + 1)
+  WHERE $1 <> '' AND left(DocPath, length($1)) = $1
+$$;
+
+-- frmDocumentManagementSettings: "EXEC DM_SaveFilesToCaliberDB '<root>'" reads the documents kept as files
+-- (DocPath, under the root where it is relative) into their DocBLOB.
+CREATE OR REPLACE FUNCTION DM_SaveFilesToCaliberDB(p_Root varchar)
+RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Documents d SET DocBLOB = f.bin
+  FROM (SELECT x.DocumentID, pg_read_binary_file(CASE WHEN x.DocPath LIKE '/%' OR x.DocPath LIKE '_:%' THEN x.DocPath ELSE coalesce($1, '') || x.DocPath END, 0, 1073741824, true) AS bin
+        FROM Documents x WHERE coalesce(x.DocPath, '') <> '' AND x.DocBLOB IS NULL AND NOT x.IsDeleted) f
+  WHERE d.DocumentID = f.DocumentID AND f.bin IS NOT NULL
+$$;
