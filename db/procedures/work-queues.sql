@@ -134,8 +134,9 @@ $$;
 CREATE OR REPLACE FUNCTION DM_SaveFilesToCaliberDB(p_Root varchar)
 RETURNS void
 LANGUAGE sql AS $$
-  UPDATE Documents d SET DocBLOB = f.bin
-  FROM (SELECT x.DocumentID, pg_read_binary_file(CASE WHEN x.DocPath LIKE '/%' OR x.DocPath LIKE '_:%' THEN x.DocPath ELSE coalesce($1, '') || x.DocPath END, 0, 1073741824, true) AS bin
-        FROM Documents x WHERE coalesce(x.DocPath, '') <> '' AND x.DocBLOB IS NULL AND NOT x.IsDeleted) f
-  WHERE d.DocumentID = f.DocumentID AND f.bin IS NOT NULL
+  UPDATE Documents d SET DocBLOB = pg_read_binary_file(f.path, 0, f.size, true)
+  FROM (SELECT p.DocumentID, p.path, (pg_stat_file(p.path, true)).size AS size
+        FROM (SELECT x.DocumentID, CASE WHEN x.DocPath LIKE '/%' OR x.DocPath LIKE '_:%' THEN x.DocPath ELSE coalesce($1, '') || x.DocPath END AS path
+              FROM Documents x WHERE coalesce(x.DocPath, '') <> '' AND x.DocBLOB IS NULL AND NOT x.IsDeleted) p) f
+  WHERE d.DocumentID = f.DocumentID AND f.size IS NOT NULL
 $$;
