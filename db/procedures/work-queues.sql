@@ -140,3 +140,191 @@ LANGUAGE sql AS $$
               FROM Documents x WHERE coalesce(x.DocPath, '') <> '' AND x.DocBLOB IS NULL AND NOT x.IsDeleted) p) f
   WHERE d.DocumentID = f.DocumentID AND f.size IS NOT NULL
 $$;
+
+-- Daily tasks: the row GetTasks and GetSingleTask hand to Task(dr): the task, its category (with the
+-- viewing user's colour overrides) and its status.
+DROP TYPE IF EXISTS TaskRow CASCADE;
+CREATE TYPE TaskRow AS (TaskID integer, TaskName varchar, TaskDesc text, IsRecurring boolean, StartDate timestamp, EndDate timestamp,
+  AllDay boolean, ActiveDays varchar, GeneratePopup boolean, Source integer, RefType integer, RefID integer, ClientID integer,
+  CreatedByID integer, CreatedByName text, TaskIsDeleted boolean, TemplateTaskID integer, LastGenerated timestamp,
+  IsCompleted boolean, CompletedBy integer, DateCompleted timestamp, UntilCompleted boolean, TaskStatusID integer,
+  NextDisplayDate timestamp, DaySelection integer, DisplayStart timestamp, DisplayEnd timestamp, Frequency integer,
+  TypeID integer, TypeName varchar, TypeDesc varchar, SystemType boolean, TypeIsDeleted boolean, NameColor integer,
+  TextColor integer, BackgroundColor integer, OverrideNameColor integer, OverrideTextColor integer,
+  OverrideBackgroundColor integer, IsLocked boolean, IsDefault boolean, ShowInCaliber boolean,
+  StatusName varchar, StatusDesc varchar, IsCompleting boolean, IsDeleted boolean, IsSystem boolean);
+
+CREATE OR REPLACE FUNCTION TaskRows(p_ViewingAsID integer) RETURNS SETOF TaskRow
+LANGUAGE sql STABLE AS $$
+  SELECT t.TaskID, t.TaskName, t.TaskDesc, t.IsRecurring, t.StartDate, t.EndDate, t.AllDay, t.ActiveDays, t.GeneratePopup,
+         t.Source, t.RefType, t.RefID, t.ClientID, t.CreatedByID,
+         CASE WHEN coalesce(t.CreatedByID, 0) = 0 THEN 'Caliber' ELSE trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')) END,
+         t.IsDeleted, t.TemplateTaskID, t.LastGenerated, t.IsCompleted, t.CompletedBy, t.DateCompleted, t.UntilCompleted,
+         t.StatusID, t.NextDisplayDate, t.DaySelection, t.DisplayStart, t.DisplayEnd, t.Frequency,
+         coalesce(ty.TypeID, 0), ty.TypeName, ty.TypeDesc, coalesce(ty.SystemType, false), coalesce(ty.IsDeleted, false),
+         ty.NameColor, ty.TextColor, ty.BackgroundColor, o.TitleColor, o.BodyColor, o.BackgroundColor,
+         coalesce(ty.IsLocked, false), coalesce(ty.IsDefault, false), coalesce(ty.ShowInCaliber, true),
+         s.StatusName, s.StatusDesc, coalesce(s.IsCompleting, false), coalesce(s.IsDeleted, false), coalesce(s.IsSystem, false)
+  FROM Tasks t
+  LEFT JOIN Employees e ON e.EmployeeID = t.CreatedByID
+  LEFT JOIN TaskTypes ty ON ty.TypeID = t.TypeID
+  LEFT JOIN TaskTypeColorOverrides o ON o.TypeID = t.TypeID AND o.UserID = $1
+  LEFT JOIN TaskStatuses s ON s.TaskStatusID = t.StatusID
+$$;
+
+-- frmTaskViewer: "[GetTasks] @EmployeeID, @ViewingAsID, @StartDate" -> the tasks linked to the employee,
+-- not deleted (the viewer picks those of the date); templates before their copies.
+CREATE OR REPLACE FUNCTION GetTasks(p_EmployeeID integer, p_ViewingAsID integer, p_StartDate timestamp) RETURNS SETOF TaskRow
+LANGUAGE sql STABLE AS $$
+  SELECT r.* FROM TaskRows($2) r
+  WHERE NOT r.TaskIsDeleted AND EXISTS (SELECT 1 FROM TaskEmployeeLinks l WHERE l.TaskID = r.TaskID AND l.EmployeeID = $1)
+  ORDER BY r.TemplateTaskID, r.StartDate, r.TaskID
+$$;
+
+-- frmAlterTask: "[GetSingleTask] @TaskID, @ViewingAsID" -> that task (a series' template).
+CREATE OR REPLACE FUNCTION GetSingleTask(p_TaskID integer, p_ViewingAsID integer) RETURNS SETOF TaskRow
+LANGUAGE sql STABLE AS $$
+  SELECT r.* FROM TaskRows($2) r WHERE r.TaskID = $1
+$$;
+
+-- Task.Save: "[SaveTask]" (@NewID out) adds a task (TaskID 0) or changes it.
+CREATE OR REPLACE FUNCTION SaveTask(p_TaskID integer, p_TaskName varchar, p_TaskDesc varchar, p_TypeID integer, p_IsRecurring boolean,
+  p_StartDate timestamp, p_EndDate timestamp, p_AllDay boolean, p_ActiveDays varchar, p_GeneratePopup boolean, p_Source integer,
+  p_RefType integer, p_RefID integer, p_ClientID integer, p_UserID integer, p_IsDeleted boolean, p_TemplateTaskID integer,
+  p_LastGenerated timestamp, p_IsCompleted boolean, p_CompletedBy integer, p_DateCompleted timestamp, p_UntilCompleted boolean,
+  p_StatusID integer, p_DaySelection integer, p_NextDisplayDate timestamp, p_DisplayStart timestamp, p_DisplayEnd timestamp,
+  p_Frequency integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_TaskID, 0) > 0 THEN
+    UPDATE Tasks SET TaskName = p_TaskName, TaskDesc = p_TaskDesc, TypeID = p_TypeID, IsRecurring = coalesce(p_IsRecurring, false),
+      StartDate = p_StartDate, EndDate = p_EndDate, AllDay = coalesce(p_AllDay, false), ActiveDays = p_ActiveDays,
+      GeneratePopup = coalesce(p_GeneratePopup, false), Source = p_Source, RefType = p_RefType, RefID = p_RefID, ClientID = p_ClientID,
+      IsDeleted = coalesce(p_IsDeleted, false), TemplateTaskID = coalesce(p_TemplateTaskID, 0), LastGenerated = p_LastGenerated,
+      IsCompleted = coalesce(p_IsCompleted, false), CompletedBy = p_CompletedBy, DateCompleted = p_DateCompleted,
+      UntilCompleted = coalesce(p_UntilCompleted, false), StatusID = p_StatusID, DaySelection = p_DaySelection,
+      NextDisplayDate = p_NextDisplayDate, DisplayStart = p_DisplayStart, DisplayEnd = p_DisplayEnd, Frequency = p_Frequency
+    WHERE TaskID = p_TaskID;
+    NewID := p_TaskID;
+  ELSE
+    INSERT INTO Tasks (TaskName, TaskDesc, TypeID, IsRecurring, StartDate, EndDate, AllDay, ActiveDays, GeneratePopup, Source, RefType,
+      RefID, ClientID, CreatedByID, IsDeleted, TemplateTaskID, LastGenerated, IsCompleted, CompletedBy, DateCompleted, UntilCompleted,
+      StatusID, DaySelection, NextDisplayDate, DisplayStart, DisplayEnd, Frequency)
+    VALUES (p_TaskName, p_TaskDesc, p_TypeID, coalesce(p_IsRecurring, false), p_StartDate, p_EndDate, coalesce(p_AllDay, false),
+      p_ActiveDays, coalesce(p_GeneratePopup, false), p_Source, p_RefType, p_RefID, p_ClientID, p_UserID, coalesce(p_IsDeleted, false),
+      coalesce(p_TemplateTaskID, 0), p_LastGenerated, coalesce(p_IsCompleted, false), p_CompletedBy, p_DateCompleted,
+      coalesce(p_UntilCompleted, false), p_StatusID, p_DaySelection, p_NextDisplayDate, p_DisplayStart, p_DisplayEnd, p_Frequency)
+    RETURNING TaskID INTO NewID;
+  END IF;
+END $$;
+
+-- Task.SaveLinks: "EXEC [DeleteTaskEmployeeLinks] <TaskID>" drops the task's employee links before they are written again.
+CREATE OR REPLACE FUNCTION DeleteTaskEmployeeLinks(p_TaskID integer) RETURNS void
+LANGUAGE sql AS $$ DELETE FROM TaskEmployeeLinks WHERE TaskID = $1 $$;
+
+-- Task.SaveLinks: "EXEC [CreateTaskEmployeeLink] <TaskID>, <EmployeeID>" shows the task to the employee.
+CREATE OR REPLACE FUNCTION CreateTaskEmployeeLink(p_TaskID integer, p_EmployeeID integer) RETURNS void
+LANGUAGE sql AS $$ INSERT INTO TaskEmployeeLinks (TaskID, EmployeeID) VALUES ($1, $2) $$;
+
+-- Task.LoadLinks: "EXEC [GetTaskLinkedEmployees] <TaskID>" -> EmployeeID of each link.
+CREATE OR REPLACE FUNCTION GetTaskLinkedEmployees(p_TaskID integer) RETURNS TABLE (EmployeeID integer)
+LANGUAGE sql STABLE AS $$ SELECT l.EmployeeID FROM TaskEmployeeLinks l WHERE l.TaskID = $1 ORDER BY l.LinkID $$;
+
+-- Task.GetEmployeeName: "EXEC [GetEmployeeName] <EmployeeID>" -> Name.
+CREATE OR REPLACE FUNCTION GetEmployeeName(p_EmployeeID integer) RETURNS TABLE (Name text)
+LANGUAGE sql STABLE AS $$
+  SELECT trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')) FROM Employees e WHERE e.EmployeeID = $1
+$$;
+
+-- frmTaskViewer: "[DeleteTaskSeries] @TemplateID, @UserID" deletes a recurring task's template and its copies.
+CREATE OR REPLACE FUNCTION DeleteTaskSeries(p_TemplateID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$ UPDATE Tasks SET IsDeleted = true WHERE TaskID = $1 OR TemplateTaskID = $1 $$;
+
+-- frmAlterTask / frmTaskViewer: "[GetTaskStatuses]" -> the statuses not deleted.
+CREATE OR REPLACE FUNCTION GetTaskStatuses() RETURNS SETOF TaskStatuses
+LANGUAGE sql STABLE AS $$ SELECT * FROM TaskStatuses s WHERE NOT s.IsDeleted ORDER BY s.TaskStatusID $$;
+
+-- TaskStatus.Save: "[SaveTaskStatus]" (@NewID out) adds or changes a status.
+CREATE OR REPLACE FUNCTION SaveTaskStatus(p_TaskStatusID integer, p_StatusName varchar, p_StatusDesc varchar, p_IsCompleting boolean,
+  p_IsDeleted boolean, p_IsSystem boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_TaskStatusID, 0) > 0 THEN
+    UPDATE TaskStatuses SET StatusName = p_StatusName, StatusDesc = p_StatusDesc, IsCompleting = coalesce(p_IsCompleting, false),
+      IsDeleted = coalesce(p_IsDeleted, false), IsSystem = coalesce(p_IsSystem, false) WHERE TaskStatusID = p_TaskStatusID;
+    NewID := p_TaskStatusID;
+  ELSE
+    INSERT INTO TaskStatuses (StatusName, StatusDesc, IsCompleting, IsDeleted, IsSystem, CreatedBy)
+    VALUES (p_StatusName, p_StatusDesc, coalesce(p_IsCompleting, false), coalesce(p_IsDeleted, false), coalesce(p_IsSystem, false), p_UserID)
+    RETURNING TaskStatusID INTO NewID;
+  END IF;
+END $$;
+
+-- frmAlterTask / frmTaskTypeList: "[GetTaskTypes] @UserID" -> the categories not deleted, with the user's colour overrides.
+CREATE OR REPLACE FUNCTION GetTaskTypes(p_UserID integer)
+RETURNS TABLE (TypeID integer, TypeName varchar, TypeDesc varchar, SystemType boolean, IsDeleted boolean, NameColor integer,
+  TextColor integer, BackgroundColor integer, OverrideNameColor integer, OverrideTextColor integer, OverrideBackgroundColor integer,
+  IsLocked boolean, IsDefault boolean, ShowInCaliber boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT t.TypeID, t.TypeName, t.TypeDesc, t.SystemType, t.IsDeleted, t.NameColor, t.TextColor, t.BackgroundColor,
+         o.TitleColor, o.BodyColor, o.BackgroundColor, t.IsLocked, t.IsDefault, t.ShowInCaliber
+  FROM TaskTypes t LEFT JOIN TaskTypeColorOverrides o ON o.TypeID = t.TypeID AND o.UserID = $1
+  WHERE NOT t.IsDeleted ORDER BY t.TypeName, t.TypeID
+$$;
+
+-- TaskType.Save: "[SaveTaskType]" (@NewID out) adds or changes a category.
+CREATE OR REPLACE FUNCTION SaveTaskType(p_TypeID integer, p_TypeName varchar, p_TypeDesc varchar, p_SystemType boolean, p_IsDeleted boolean,
+  p_UserID integer, p_NameColor integer, p_TextColor integer, p_BackgroundColor integer, p_IsDefault boolean, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_TypeID, 0) > 0 THEN
+    UPDATE TaskTypes SET TypeName = p_TypeName, TypeDesc = p_TypeDesc, SystemType = coalesce(p_SystemType, false),
+      IsDeleted = coalesce(p_IsDeleted, false), NameColor = p_NameColor, TextColor = p_TextColor, BackgroundColor = p_BackgroundColor,
+      IsDefault = coalesce(p_IsDefault, false) WHERE TypeID = p_TypeID;
+    NewID := p_TypeID;
+  ELSE
+    INSERT INTO TaskTypes (TypeName, TypeDesc, SystemType, IsDeleted, NameColor, TextColor, BackgroundColor, IsDefault, CreatedBy)
+    VALUES (p_TypeName, p_TypeDesc, coalesce(p_SystemType, false), coalesce(p_IsDeleted, false), p_NameColor, p_TextColor,
+      p_BackgroundColor, coalesce(p_IsDefault, false), p_UserID)
+    RETURNING TypeID INTO NewID;
+  END IF;
+END $$;
+
+-- frmColorPicker: "[SaveTaskColorOverride] @UserID, @TypeID, @InsertOverride, @TitleColor, @BodyColor, @BackgroundColor"
+-- changes the user's colours for the category; a missing row is added only with @InsertOverride.
+CREATE OR REPLACE FUNCTION SaveTaskColorOverride(p_UserID integer, p_TypeID integer, p_InsertOverride boolean, p_TitleColor integer,
+  p_BodyColor integer, p_BackgroundColor integer) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE TaskTypeColorOverrides SET TitleColor = p_TitleColor, BodyColor = p_BodyColor, BackgroundColor = p_BackgroundColor
+  WHERE UserID = p_UserID AND TypeID = p_TypeID;
+  IF NOT FOUND AND p_InsertOverride THEN
+    INSERT INTO TaskTypeColorOverrides (UserID, TypeID, TitleColor, BodyColor, BackgroundColor)
+    VALUES (p_UserID, p_TypeID, p_TitleColor, p_BodyColor, p_BackgroundColor);
+  END IF;
+END $$;
+
+-- frmTaskViewer: "[LoadTaskSettings] @UserID" -> the user's task-panel settings.
+CREATE OR REPLACE FUNCTION LoadTaskSettings(p_UserID integer) RETURNS SETOF TaskSettings
+LANGUAGE sql STABLE AS $$ SELECT * FROM TaskSettings s WHERE s.UserID = $1 AND NOT s.IsDeleted ORDER BY s.SettingID $$;
+
+-- TaskSettings.Save: "[SaveTaskSettings]" (@NewID out) adds or changes the user's settings.
+CREATE OR REPLACE FUNCTION SaveTaskSettings(p_SettingID integer, p_UserID integer, p_DisplayMilitary boolean, p_AutoRefresh boolean,
+  p_AutoScroll boolean, p_DayStartHour integer, p_DayStartMinute integer, p_DayEndHour integer, p_DayEndMinute integer,
+  p_HideTimeMessage boolean, p_IsDeleted boolean, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_SettingID, 0) > 0 THEN
+    UPDATE TaskSettings SET UserID = p_UserID, MilitaryTime = coalesce(p_DisplayMilitary, false), AutoRefresh = coalesce(p_AutoRefresh, false),
+      AutoScroll = coalesce(p_AutoScroll, false), DayStartHour = p_DayStartHour, DayStartMinute = p_DayStartMinute,
+      DayEndHour = p_DayEndHour, DayEndMinute = p_DayEndMinute, HideTimeMessage = coalesce(p_HideTimeMessage, false),
+      IsDeleted = coalesce(p_IsDeleted, false) WHERE SettingID = p_SettingID;
+    NewID := p_SettingID;
+  ELSE
+    INSERT INTO TaskSettings (UserID, MilitaryTime, AutoRefresh, AutoScroll, DayStartHour, DayStartMinute, DayEndHour, DayEndMinute,
+      HideTimeMessage, IsDeleted)
+    VALUES (p_UserID, coalesce(p_DisplayMilitary, false), coalesce(p_AutoRefresh, false), coalesce(p_AutoScroll, false), p_DayStartHour,
+      p_DayStartMinute, p_DayEndHour, p_DayEndMinute, coalesce(p_HideTimeMessage, false), coalesce(p_IsDeleted, false))
+    RETURNING SettingID INTO NewID;
+  END IF;
+END $$;
