@@ -328,3 +328,47 @@ BEGIN
     RETURNING SettingID INTO NewID;
   END IF;
 END $$;
+
+-- Alert.SaveAlert: "[SaveAlertNew]" (@NewAlertID out) stores a new alert.
+CREATE OR REPLACE FUNCTION SaveAlertNew(p_AlertType integer, p_AlertText text, p_AlertDate timestamp, p_UserID integer, p_TaskID integer,
+  p_SourceID integer, p_SourceReportID integer, p_SourceType integer, p_ClientID integer, p_NoteRefType integer, p_AlertHTML text,
+  OUT NewAlertID integer)
+LANGUAGE sql AS $$
+  INSERT INTO Alerts (AlertType, AlertText, AlertDate, CreatedBy, TaskID, SourceID, SourceReportID, SourceType, ClientID, RefType, AlertHTML)
+  VALUES ($1, $2, coalesce($3, now()::timestamp), $4, $5, $6, $7, $8, $9, $10, $11) RETURNING AlertID
+$$;
+
+-- frmSendMessage / AlertEngine: "[CreateAlertSubscription] <UserID>, <AlertID>, <DisplayOn or NULL>" hands the alert
+-- to the user, shown from DisplayOn (now when NULL).
+CREATE OR REPLACE FUNCTION CreateAlertSubscription(p_UserID integer, p_AlertID integer, p_DisplayOn timestamp) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO AlertLinks (AlertID, UserID, DisplayOn) VALUES ($2, $1, $3)
+$$;
+
+-- AlertEngine.CreateAlertMessageLinks: "[CreateAlertMessageLink] @UserType, @UserID, @AlertID" hands the alert to the user.
+CREATE OR REPLACE FUNCTION CreateAlertMessageLink(p_UserType integer, p_UserID integer, p_AlertID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO AlertLinks (AlertID, UserID, UserType) VALUES ($3, $2, $1)
+$$;
+
+-- frmAlerts: "[GetNewUserAlerts] @UserID, @LastAlertDate" -> the user's alerts not handled whose display time has come.
+CREATE OR REPLACE FUNCTION GetNewUserAlerts(p_UserID integer, p_LastAlertDate timestamp)
+RETURNS TABLE (AlertID integer, AlertType integer, AlertText text, AlertDate timestamp, SourceId integer, TaskID integer,
+  SourceReportID integer, SourceType integer, IsDisplayed boolean, ClientID integer, RefType integer, DisplayOn timestamp, AlertHTML text)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AlertID, a.AlertType, a.AlertText, a.AlertDate, a.SourceID, a.TaskID, a.SourceReportID, a.SourceType, l.IsDisplayed,
+         a.ClientID, a.RefType, l.DisplayOn, a.AlertHTML
+  FROM AlertLinks l JOIN Alerts a ON a.AlertID = l.AlertID
+  WHERE l.UserID = $1 AND NOT l.Handled AND coalesce(l.DisplayOn, a.AlertDate, now()::timestamp) <= now()::timestamp
+  ORDER BY a.AlertDate, a.AlertID
+$$;
+
+-- frmAlerts: "[SetAlertLinkHandled] @AlertID, @UserID" marks the user's alert handled.
+CREATE OR REPLACE FUNCTION SetAlertLinkHandled(p_AlertID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE AlertLinks SET Handled = true, HandledDate = now()::timestamp WHERE AlertID = $1 AND UserID = $2
+$$;
+
+-- frmAlerts / frmSendMessage: "EXEC [GetServerDateTime]" -> the server's time (read as a scalar, d).
+CREATE OR REPLACE FUNCTION GetServerDateTime() RETURNS TABLE (d timestamp)
+LANGUAGE sql STABLE AS $$ SELECT now()::timestamp $$;

@@ -89,3 +89,14 @@ ALTER TABLE TaskSettings ADD COLUMN IF NOT EXISTS DayEndHour integer;
 ALTER TABLE TaskSettings ADD COLUMN IF NOT EXISTS DayEndMinute integer;
 ALTER TABLE TaskSettings ADD COLUMN IF NOT EXISTS HideTimeMessage boolean NOT NULL DEFAULT false;
 ALTER TABLE TaskSettings ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+-- An alert handed to one user (CreateAlertSubscription, CreateAlertMessageLink, GetNewUserAlerts,
+-- SetAlertLinkHandled; Alert.SetReminderDate and frmMain update Handled, IsDisplayed, DisplayOn).
+CREATE TABLE IF NOT EXISTS AlertLinks (AlertLinkID serial PRIMARY KEY);
+ALTER TABLE AlertLinks ADD COLUMN IF NOT EXISTS AlertID integer;
+ALTER TABLE AlertLinks ADD COLUMN IF NOT EXISTS UserID integer;
+ALTER TABLE AlertLinks ADD COLUMN IF NOT EXISTS UserType integer;
+ALTER TABLE AlertLinks ADD COLUMN IF NOT EXISTS Handled boolean NOT NULL DEFAULT false;
+ALTER TABLE AlertLinks ADD COLUMN IF NOT EXISTS IsDisplayed boolean NOT NULL DEFAULT false;
+ALTER TABLE AlertLinks ADD COLUMN IF NOT EXISTS DisplayOn timestamp;
+ALTER TABLE AlertLinks ADD COLUMN IF NOT EXISTS HandledDate timestamp;
