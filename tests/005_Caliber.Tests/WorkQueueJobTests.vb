@@ -1,0 +1,92 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+' Work-queue jobs (notes, messages and alerts, daily tasks) through the program's own forms and
+' classes, on the local database, from the point behind the edition check.
+Public Class WorkQueueJobTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Caliber.Globals.DT = mDB.Data
+        Common_Objects.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+        ' The notes part keeps its own data object (a module of the part).
+        GetType(Notes.frmNote).Assembly.GetType("Notes.Globals").GetProperty("DT").SetValue(Nothing, mDB.Data)
+    End Sub
+
+    Private Shared Function Field(owner As Object, name As String) As Object
+        Return owner.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(owner)
+    End Function
+
+    ' Notes (frmNote): a note saved on an account opens in the note form with its text and author.
+    <Fact>
+    Public Sub ASavedNote_OpensInTheNoteForm()
+        Dim er As String = ""
+        Dim n As New CommonClasses.Note(New CaliberData.ConnectionParameters(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, SharedObjects.Globals.gUsr))
+        n.RefType = AlmeVo.Enums.ObjectTypes.UnitAccount
+        n.RefID = 1
+        n.Type = AlmeVo.Enums.NoteTypes.PrimaryContact
+        n.NoteText = "Gate code changed"
+        n.NoteDate = Now
+        n.AuthorID = 1
+        Assert.True(n.Save(er), er)
+        Assert.True(n.NoteID > 0)
+        Sta.Run(Sub()
+                    Using f As New Notes.frmNote(n.NoteID, True, AlmeVo.Enums.NoteTypes.PrimaryContact, False, 0)
+                        Dim loaded = CType(Field(f, "curNote"), CommonClasses.Note)
+                        Assert.Equal(n.NoteID, loaded.NoteID)
+                        Assert.Equal("Gate code changed", loaded.NoteText)
+                        Assert.False(String.IsNullOrEmpty(loaded.Author))
+                    End Using
+                End Sub)
+    End Sub
+
+    ' Messages and alerts (frmSendMessage): a message sent to a user is among that user's new
+    ' alerts, and no longer once handled.
+    <Fact>
+    Public Sub ASentMessage_IsANewAlertOfTheRecipient()
+        Dim er As String = ""
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmSendMessage()
+                        Dim txt = CType(f.GetType().GetProperty("txtMessage", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(f), Control)
+                        txt.Text = "Pool is closed today"
+                        f.GetType().GetField("mSendList", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, New List(Of SharedObjects.ComboObj) From {New SharedObjects.ComboObj(1, "manager")})
+                        Dim args = New Object() {er}
+                        Assert.True(CBool(f.GetType().GetMethod("SendMessage", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, args)), CStr(args(0)))
+                    End Using
+                End Sub)
+        Dim ds As New DataSet
+        Assert.True(mDB.Data.SelectFill("EXEC [GetNewUserAlerts] 1, '2000-01-01'", "A", ds, er), er)
+        Dim row = ds.Tables("A").Rows.Cast(Of DataRow).Last(Function(r) CStr(r("AlertText")).EndsWith("Pool is closed today"))
+        Dim alert As New Alerts.Alert(row)
+        Assert.True(alert.AlertID > 0)
+        Assert.True(mDB.Data.ExecuteSQL("EXEC [SetAlertLinkHandled] " & alert.AlertID & ", 1", er), er)
+        ds = New DataSet
+        Assert.True(mDB.Data.SelectFill("EXEC [GetNewUserAlerts] 1, '2000-01-01'", "A", ds, er), er)
+        Assert.DoesNotContain(ds.Tables("A").Rows.Cast(Of DataRow), Function(r) CInt(r("AlertID")) = alert.AlertID)
+    End Sub
+
+    ' Daily tasks (frmTaskViewer): a task saved for the user is listed by the user's task viewer.
+    <Fact>
+    Public Sub ASavedTask_IsListedByTheTaskViewer()
+        Dim er As String = ""
+        Dim t As New Tasks.Task() With {.TaskName = "Call the roofer", .TaskDesc = "Quote for unit 2", .StartDate = Today,
+                                       .AllDay = True, .ActiveDays = "1111111", .UntilCompleted = True,
+                                       .TaskType = New Tasks.TaskType()}
+        Assert.True(t.Save(er), er)
+        Assert.True(t.TaskID > 0)
+        Sta.Run(Sub()
+                    Using f As New Tasks.frmTaskViewer(1, True, "Caliber", False)
+                        Dim args = New Object() {"", False}
+                        Assert.True(CBool(GetType(Tasks.frmTaskViewer).GetMethod("LoadTasks", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, args)), CStr(args(0)))
+                        Dim list = CType(Field(f, "mTaskList"), List(Of Tasks.Task))
+                        Assert.Contains(list, Function(x) x.TaskID = t.TaskID AndAlso x.TaskName = "Call the roofer")
+                    End Using
+                End Sub)
+    End Sub
+
+End Class
