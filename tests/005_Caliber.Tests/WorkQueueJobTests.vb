@@ -71,8 +71,26 @@ Public Class WorkQueueJobTests
     End Sub
 
     ' Daily tasks (frmTaskViewer): a task saved for the user is listed by the user's task viewer.
+    ' The tasks part opens its data from the saved connection settings, kept here in a folder of
+    ' the test's own.
     <Fact>
     Public Sub ASavedTask_IsListedByTheTaskViewer()
+        Dim er As String = ""
+        Dim home As String = IO.Path.Combine(IO.Path.GetTempPath(), "workq-tests-" & Guid.NewGuid().ToString("N"))
+        Dim oldHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        IO.Directory.CreateDirectory(home)
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", home)
+        Try
+            Assert.True(New CaliberData.ConnectionSettings With {.ConnectionString = mDB.Data.ConnectionString,
+                                                                 .ConnectionType = AlmeVo.Enums.ConnectionTypes.DirectOnly}.Save(er), er)
+            TaskIsListed()
+        Finally
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", oldHome)
+            IO.Directory.Delete(home, True)
+        End Try
+    End Sub
+
+    Private Sub TaskIsListed()
         Dim er As String = ""
         Dim t As New Tasks.Task() With {.TaskName = "Call the roofer", .TaskDesc = "Quote for unit 2", .StartDate = Today,
                                        .AllDay = True, .ActiveDays = "1111111", .UntilCompleted = True,
