@@ -372,3 +372,47 @@ $$;
 -- frmAlerts / frmSendMessage: "EXEC [GetServerDateTime]" -> the server's time (read as a scalar, d).
 CREATE OR REPLACE FUNCTION GetServerDateTime() RETURNS TABLE (d timestamp)
 LANGUAGE sql STABLE AS $$ SELECT now()::timestamp $$;
+
+-- The alert toolbox's "go to" captions (frmAlerts) and the architectural letters: the address of a home
+-- (Address1, Number).
+CREATE OR REPLACE FUNCTION GetUnitAddressForAlertNotification(p_UnitID integer) RETURNS TABLE (Address1 varchar, Number varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT u.Address1::varchar, u.UnitNumber::varchar FROM Units u WHERE u.UnitID = $1
+$$;
+
+-- frmAlerts: "[GetViolationNumberFromViolationID] @ViolationID" -> the violation's number (scalar).
+CREATE OR REPLACE FUNCTION GetViolationNumberFromViolationID(p_ViolationID integer) RETURNS TABLE (ViolationNumber varchar)
+LANGUAGE sql STABLE AS $$ SELECT v.ViolationNumber::varchar FROM Violations v WHERE v.ViolationID = $1 $$;
+
+-- frmAlerts: "[GetWorkOrderNumberFromProblemID] @ProblemID" -> the work order's number (scalar).
+CREATE OR REPLACE FUNCTION GetWorkOrderNumberFromProblemID(p_ProblemID integer) RETURNS TABLE (WorkOrderNumber varchar)
+LANGUAGE sql STABLE AS $$ SELECT p.WorkOrderNumber::varchar FROM MaintenanceProblems p WHERE p.ProblemID = $1 $$;
+
+-- frmAlerts: "[GetAccountNumberFromUnitAccountID] @UnitAccountID" -> the account number (scalar).
+CREATE OR REPLACE FUNCTION GetAccountNumberFromUnitAccountID(p_UnitAccountID integer) RETURNS TABLE (AccountNumber varchar)
+LANGUAGE sql STABLE AS $$ SELECT ua.AccountNumber::varchar FROM UnitAccounts ua WHERE ua.UnitAccountID = $1 $$;
+
+-- frmAlerts: "[GetCompanyNameFromVendorID] @VendorID" -> the vendor's company name (scalar).
+CREATE OR REPLACE FUNCTION GetCompanyNameFromVendorID(p_VendorID integer) RETURNS TABLE (CompanyName varchar)
+LANGUAGE sql STABLE AS $$ SELECT coalesce(v.CompanyName, v.VendorName)::varchar FROM Vendors v WHERE v.VendorID = $1 $$;
+
+-- frmAlerts: "[GetInvoiceNumberFromInvoiceID] @InvoiceID" -> the invoice number (scalar).
+CREATE OR REPLACE FUNCTION GetInvoiceNumberFromInvoiceID(p_InvoiceID integer) RETURNS TABLE (InvoiceNumber varchar)
+LANGUAGE sql STABLE AS $$ SELECT i.InvoiceNumber::varchar FROM Invoices i WHERE i.InvoiceID = $1 $$;
+
+-- frmAlerts: "[GetClientContactNameFromClientContactID] @ClientContactID" -> the contact's name (scalar).
+CREATE OR REPLACE FUNCTION GetClientContactNameFromClientContactID(p_ClientContactID integer) RETURNS TABLE (Name varchar)
+LANGUAGE sql STABLE AS $$ SELECT c.Name::varchar FROM ClientContacts c WHERE c.ClientContactID = $1 $$;
+
+-- frmAlerts: "[GetAccountNumberFromDelinquencyID] @DelinquencyID" -> the delinquent account's number (scalar).
+CREATE OR REPLACE FUNCTION GetAccountNumberFromDelinquencyID(p_DelinquencyID integer) RETURNS TABLE (AccountNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT ua.AccountNumber::varchar FROM Delinquencies d JOIN UnitAccounts ua ON ua.UnitAccountID = d.UnitAccountID WHERE d.DelinquencyID = $1
+$$;
+
+-- frmAlerts: "[GetArchitecturalInfoForAlertNotifications] @ArchitecturalID" -> the address of the request's home
+-- (Address1, Number).
+CREATE OR REPLACE FUNCTION GetArchitecturalInfoForAlertNotifications(p_ArchitecturalID integer) RETURNS TABLE (Address1 varchar, Number varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT u.Address1::varchar, u.UnitNumber::varchar FROM ArchitecturalItems a JOIN Units u ON u.UnitID = a.UnitID WHERE a.ArchitecturalID = $1
+$$;

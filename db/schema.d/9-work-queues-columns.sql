@@ -100,3 +100,10 @@ ALTER TABLE AlertLinks ADD COLUMN IF NOT EXISTS Handled boolean NOT NULL DEFAULT
 ALTER TABLE AlertLinks ADD COLUMN IF NOT EXISTS IsDisplayed boolean NOT NULL DEFAULT false;
 ALTER TABLE AlertLinks ADD COLUMN IF NOT EXISTS DisplayOn timestamp;
 ALTER TABLE AlertLinks ADD COLUMN IF NOT EXISTS HandledDate timestamp;
+
+-- Architectural requests (frmArchitectural reads ClientID, GroupID, UnitID by ArchitecturalID).
+CREATE TABLE IF NOT EXISTS ArchitecturalItems (ArchitecturalID serial PRIMARY KEY);
+ALTER TABLE ArchitecturalItems ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE ArchitecturalItems ADD COLUMN IF NOT EXISTS GroupID integer;
+ALTER TABLE ArchitecturalItems ADD COLUMN IF NOT EXISTS UnitID integer;
+ALTER TABLE ArchitecturalItems ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
