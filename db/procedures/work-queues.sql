@@ -416,3 +416,23 @@ CREATE OR REPLACE FUNCTION GetArchitecturalInfoForAlertNotifications(p_Architect
 LANGUAGE sql STABLE AS $$
   SELECT u.Address1::varchar, u.UnitNumber::varchar FROM ArchitecturalItems a JOIN Units u ON u.UnitID = a.UnitID WHERE a.ArchitecturalID = $1
 $$;
+
+-- frmAltHistory: "EXEC [GetAlertHistory] <UserID>, <filter>" -> two tables, handed over as cursors (the stand-in
+-- reads them as the procedure's result sets): the user's alerts of the period (filter 0-3: the past 3, 6, 9,
+-- 12 months; 4: all) and, by AlertID, the user's link to each (shown, handled, reminder).
+CREATE OR REPLACE FUNCTION GetAlertHistory(p_UserID integer, p_Filter integer)
+RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+DECLARE v_from timestamp := CASE WHEN p_Filter BETWEEN 0 AND 3 THEN now()::timestamp - make_interval(months => 3 * (p_Filter + 1)) ELSE '-infinity'::timestamp END;
+BEGIN
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'getalerthistory_alerts') THEN EXECUTE 'CLOSE getalerthistory_alerts'; END IF;
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'getalerthistory_links') THEN EXECUTE 'CLOSE getalerthistory_links'; END IF;
+  EXECUTE 'DECLARE getalerthistory_alerts CURSOR WITH HOLD FOR
+    SELECT a.AlertID, a.AlertType, a.AlertDate, a.AlertText, a.SourceID, a.SourceType, a.ClientID FROM Alerts a
+    WHERE a.AlertDate >= $2 AND EXISTS (SELECT 1 FROM AlertLinks l WHERE l.AlertID = a.AlertID AND l.UserID = $1)
+    ORDER BY a.AlertDate DESC, a.AlertID DESC' USING p_UserID, v_from;
+  EXECUTE 'DECLARE getalerthistory_links CURSOR WITH HOLD FOR
+    SELECT l.AlertID, l.IsDisplayed, l.Handled, l.HandledDate, l.DisplayOn FROM AlertLinks l JOIN Alerts a ON a.AlertID = l.AlertID
+    WHERE l.UserID = $1 AND a.AlertDate >= $2 ORDER BY l.AlertID' USING p_UserID, v_from;
+  RETURN NEXT 'getalerthistory_alerts';
+  RETURN NEXT 'getalerthistory_links';
+END $$;
