@@ -436,3 +436,86 @@ BEGIN
   RETURN NEXT 'getalerthistory_alerts';
   RETURN NEXT 'getalerthistory_links';
 END $$;
+
+-- frmAlertSubscriptions / frmConfigureAlerts: "EXEC [LoadStaticAlertTypes]" -> the static alert kinds.
+CREATE OR REPLACE FUNCTION LoadStaticAlertTypes() RETURNS TABLE (ID integer, AlertTypeID integer, AlertTypeText text, Enabled boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT t.ID, t.AlertTypeID, t.AlertTypeText, t.Enabled FROM AlertTypes t WHERE t.IsStatic AND NOT t.IsDeleted ORDER BY t.AlertTypeText, t.ID
+$$;
+
+-- frmAlertSubscriptions / frmConfigureAlerts: "EXEC [LoadAllAlertTypes]" -> the configured alert kinds.
+CREATE OR REPLACE FUNCTION LoadAllAlertTypes() RETURNS TABLE (ID integer, AlertTypeID integer, AlertTypeText text, DisplayName text, Enabled boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT t.ID, t.AlertTypeID, t.AlertTypeText, t.DisplayName, t.Enabled FROM AlertTypes t WHERE NOT t.IsStatic AND NOT t.IsDeleted
+  ORDER BY t.AlertTypeID, t.ID
+$$;
+
+-- frmAlertSubscriptions: "EXEC [LoadUserSubscriptions] <UserID>" -> the alert kinds (AlertTypeID = AlertTypes.ID) the user takes.
+CREATE OR REPLACE FUNCTION LoadUserSubscriptions(p_UserID integer) RETURNS TABLE (SubscriptionID integer, AlertTypeID integer, UserID integer, Enabled boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT s.SubscriptionID, s.AlertTypeID, s.UserID, s.Enabled FROM AlertSubscriptions s WHERE s.UserID = $1 AND s.Enabled
+$$;
+
+-- frmAlertSubscriptions / frmConfigureAlerts: "EXEC [LoadAllAlertParams]" -> every alert kind's settings.
+CREATE OR REPLACE FUNCTION LoadAllAlertParams() RETURNS SETOF AlertParameters
+LANGUAGE sql STABLE AS $$ SELECT * FROM AlertParameters p ORDER BY p.AlertTypeID, p.AlertParameterID $$;
+
+-- frmAlertSubscriptions.UpdateSubscription: "SaveAlertSubscription @AlertTypeID, @SubscriptionUserID, @Enabled, @UserID"
+-- switches the user's subscription to the alert kind on or off.
+CREATE OR REPLACE FUNCTION SaveAlertSubscription(p_AlertTypeID integer, p_SubscriptionUserID integer, p_Enabled boolean, p_UserID integer) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE AlertSubscriptions SET Enabled = coalesce(p_Enabled, false), ModifiedBy = p_UserID WHERE AlertTypeID = p_AlertTypeID AND UserID = p_SubscriptionUserID;
+  IF NOT FOUND THEN
+    INSERT INTO AlertSubscriptions (AlertTypeID, UserID, Enabled, ModifiedBy) VALUES (p_AlertTypeID, p_SubscriptionUserID, coalesce(p_Enabled, false), p_UserID);
+  END IF;
+END $$;
+
+-- AlertEvent.Save: "SaveAlertType" (@NewID out) adds (AlertID 0) or changes an alert kind.
+CREATE OR REPLACE FUNCTION SaveAlertType(p_AlertID integer, p_AlertTypeID integer, p_AlertTypeText text, p_UserID integer, p_DisplayName text, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_AlertID, 0) > 0 THEN
+    UPDATE AlertTypes SET AlertTypeID = p_AlertTypeID, AlertTypeText = p_AlertTypeText, DisplayName = p_DisplayName WHERE ID = p_AlertID;
+    NewID := p_AlertID;
+  ELSE
+    INSERT INTO AlertTypes (AlertTypeID, AlertTypeText, DisplayName, CreatedBy) VALUES (p_AlertTypeID, p_AlertTypeText, p_DisplayName, p_UserID)
+    RETURNING ID INTO NewID;
+  END IF;
+END $$;
+
+-- AlertEvent.SaveAlertParam: "SaveAlertParameter" stores one setting of the alert kind (its old settings are
+-- deleted by frmConfigureAlerts first).
+CREATE OR REPLACE FUNCTION SaveAlertParameter(p_AlertTypeID integer, p_AlertParameterType integer, p_AlertParameterName text,
+  p_AlertParameterValue text, p_Display boolean, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO AlertParameters (AlertTypeID, AlertParameterType, AlertParameterName, AlertParameterValue, Display, CreatedBy)
+  VALUES ($1, $2, $3, $4, coalesce($5, false), $6)
+$$;
+
+-- StaticAlertType.Save: "UpdateStaticAlert" (@NewID out) switches a static alert kind on or off, adding it when new.
+CREATE OR REPLACE FUNCTION UpdateStaticAlert(p_AlertID integer, p_AlertTypeID integer, p_AlertTypeText text, p_Enabled boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_AlertID, 0) > 0 THEN
+    UPDATE AlertTypes SET AlertTypeID = p_AlertTypeID, AlertTypeText = p_AlertTypeText, Enabled = coalesce(p_Enabled, false) WHERE ID = p_AlertID;
+    NewID := p_AlertID;
+  ELSE
+    INSERT INTO AlertTypes (AlertTypeID, AlertTypeText, Enabled, IsStatic, CreatedBy) VALUES (p_AlertTypeID, p_AlertTypeText, coalesce(p_Enabled, false), true, p_UserID)
+    RETURNING ID INTO NewID;
+  END IF;
+END $$;
+
+-- AlertEngine: "EXEC [GetAlertIDByType] <event type>, <enabled>" -> the alert kind of the event (scalar; the first).
+CREATE OR REPLACE FUNCTION GetAlertIDByType(p_AlertTypeID integer, p_Enabled boolean) RETURNS TABLE (ID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT t.ID FROM AlertTypes t WHERE t.AlertTypeID = $1 AND NOT t.IsDeleted AND (NOT $2 OR t.Enabled) ORDER BY t.IsStatic DESC, t.ID LIMIT 1
+$$;
+
+-- AlertEngine: "[CreateSubscriptions] <AlertTypeID>, <AlertID>, <ClientID>, <DisplayOn or NULL>" hands the alert to every
+-- user subscribed to its alert kind.
+CREATE OR REPLACE FUNCTION CreateSubscriptions(p_AlertTypeID integer, p_AlertID integer, p_ClientID integer, p_DisplayOn timestamp) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO AlertLinks (AlertID, UserID, DisplayOn)
+  SELECT $2, s.UserID, $4 FROM AlertSubscriptions s WHERE s.AlertTypeID = $1 AND s.Enabled
+$$;

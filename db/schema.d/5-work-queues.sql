@@ -16,3 +16,27 @@ CREATE TABLE IF NOT EXISTS Alerts (
   RefType integer,
   AlertHTML text
 );
+
+-- Alert kinds a user may subscribe to (frmConfigureAlerts, frmAlertSubscriptions): AlertTypeID is the event
+-- type; the static ones (IsStatic) are switched on or off as a whole (UpdateStaticAlert).
+CREATE TABLE IF NOT EXISTS AlertTypes (
+  ID serial PRIMARY KEY,
+  AlertTypeID integer,
+  AlertTypeText text,
+  DisplayName text,
+  IsStatic boolean NOT NULL DEFAULT false,
+  Enabled boolean NOT NULL DEFAULT true,
+  CreatedBy integer,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+-- The settings of an alert kind (SaveAlertParameter; AlertTypeID is AlertTypes.ID).
+CREATE TABLE IF NOT EXISTS AlertParameters (
+  AlertParameterID serial PRIMARY KEY,
+  AlertTypeID integer,
+  AlertParameterType integer,
+  AlertParameterName text,
+  AlertParameterValue text,
+  Display boolean NOT NULL DEFAULT false,
+  CreatedBy integer
+);

@@ -107,3 +107,10 @@ ALTER TABLE ArchitecturalItems ADD COLUMN IF NOT EXISTS ClientID integer;
 ALTER TABLE ArchitecturalItems ADD COLUMN IF NOT EXISTS GroupID integer;
 ALTER TABLE ArchitecturalItems ADD COLUMN IF NOT EXISTS UnitID integer;
 ALTER TABLE ArchitecturalItems ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+-- A user's subscription to an alert kind (SaveAlertSubscription, LoadUserSubscriptions, CreateSubscriptions).
+CREATE TABLE IF NOT EXISTS AlertSubscriptions (SubscriptionID serial PRIMARY KEY);
+ALTER TABLE AlertSubscriptions ADD COLUMN IF NOT EXISTS AlertTypeID integer;
+ALTER TABLE AlertSubscriptions ADD COLUMN IF NOT EXISTS UserID integer;
+ALTER TABLE AlertSubscriptions ADD COLUMN IF NOT EXISTS Enabled boolean NOT NULL DEFAULT true;
+ALTER TABLE AlertSubscriptions ADD COLUMN IF NOT EXISTS ModifiedBy integer;
