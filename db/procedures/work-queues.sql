@@ -519,3 +519,28 @@ LANGUAGE sql AS $$
   INSERT INTO AlertLinks (AlertID, UserID, DisplayOn)
   SELECT $2, s.UserID, $4 FROM AlertSubscriptions s WHERE s.AlertTypeID = $1 AND s.Enabled
 $$;
+
+-- frmSelectARParameters: "EXEC [LoadGroupsShortByClientID] <ClientID>" -> the association's groups (GroupID, GroupName, ClientID).
+CREATE OR REPLACE FUNCTION LoadGroupsShortByClientID(p_ClientID integer) RETURNS TABLE (GroupID integer, GroupName varchar, ClientID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT g.GroupID, g.GroupName::varchar, g.ClientID FROM Groups g WHERE g.ClientID = $1 AND NOT coalesce(g.IsDeleted, false) ORDER BY g.GroupName, g.GroupID
+$$;
+
+-- frmSelectARParameters: "EXEC [LoadAllUnitAccountsShortFromGroupID] <GroupID>" -> the group's accounts (UnitAccountID, AccountNumber).
+CREATE OR REPLACE FUNCTION LoadAllUnitAccountsShortFromGroupID(p_GroupID integer) RETURNS TABLE (UnitAccountID integer, AccountNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT ua.UnitAccountID, ua.AccountNumber::varchar FROM UnitAccounts ua LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  WHERE coalesce(ua.GroupID, u.GroupID) = $1 AND NOT ua.IsDeleted ORDER BY ua.AccountNumber
+$$;
+
+-- frmSelectAPParameters: "EXEC [LoadVendorsForAlertParamsShort]" -> the vendors (VendorID, VendorName).
+CREATE OR REPLACE FUNCTION LoadVendorsForAlertParamsShort() RETURNS TABLE (VendorID integer, VendorName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT v.VendorID, coalesce(v.VendorName, v.CompanyName)::varchar FROM Vendors v WHERE NOT v.IsDeleted ORDER BY 2
+$$;
+
+-- frmSelectAPParameters: "EXEC [LoadOtherPayeesForAlertParams]" -> the other payees (PayeeID, PayeeName).
+CREATE OR REPLACE FUNCTION LoadOtherPayeesForAlertParams() RETURNS TABLE (PayeeID integer, PayeeName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT p.PayeeID, p.PayeeName::varchar FROM OtherPayees p WHERE NOT p.IsDeleted ORDER BY p.PayeeName
+$$;
