@@ -544,3 +544,58 @@ CREATE OR REPLACE FUNCTION LoadOtherPayeesForAlertParams() RETURNS TABLE (PayeeI
 LANGUAGE sql STABLE AS $$
   SELECT p.PayeeID, p.PayeeName::varchar FROM OtherPayees p WHERE NOT p.IsDeleted ORDER BY p.PayeeName
 $$;
+
+-- frmProcesses: "EXEC ARC_LoadProcesses" -> the master architectural processes (ProcessID, Name).
+CREATE OR REPLACE FUNCTION ARC_LoadProcesses() RETURNS SETOF ARC_Processes
+LANGUAGE sql STABLE AS $$ SELECT * FROM ARC_Processes p WHERE NOT p.IsDeleted ORDER BY p.Name, p.ProcessID $$;
+
+-- ARCProcessX.Save: "ARC_SaveProcess @ProcessID, @Name, @UserID" (@NewID out) adds or renames a process.
+CREATE OR REPLACE FUNCTION ARC_SaveProcess(p_ProcessID integer, p_Name varchar, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_ProcessID, 0) > 0 THEN
+    UPDATE ARC_Processes SET Name = p_Name, LastModified = now()::timestamp, ModifiedBy = p_UserID WHERE ProcessID = p_ProcessID;
+    NewID := p_ProcessID;
+  ELSE
+    INSERT INTO ARC_Processes (Name, CreatedBy) VALUES (p_Name, p_UserID) RETURNING ProcessID INTO NewID;
+  END IF;
+END $$;
+
+-- frmProcesses / frmStageFee: "EXEC ARC_LoadSubmissionTypes" -> the submission kinds (ID, SubmissionType, Description).
+CREATE OR REPLACE FUNCTION ARC_LoadSubmissionTypes() RETURNS SETOF ARC_SubmissionTypes
+LANGUAGE sql STABLE AS $$ SELECT * FROM ARC_SubmissionTypes t WHERE NOT t.IsDeleted ORDER BY t.SubmissionType, t.ID $$;
+
+-- ARCProcessX.LoadStages: "EXEC ARC_LoadStagesForProcess <ProcessID>" -> the process's stages.
+CREATE OR REPLACE FUNCTION ARC_LoadStagesForProcess(p_ProcessID integer) RETURNS SETOF ARC_Stages
+LANGUAGE sql STABLE AS $$ SELECT * FROM ARC_Stages s WHERE s.ProcessID = $1 AND NOT s.IsDeleted ORDER BY s.StageID $$;
+
+-- Stage.Save: "ARC_SaveStage" (@NewID out) adds or changes a stage; the e-mail and letter "on completion"
+-- flags are the stage's ...OnDeparture columns.
+CREATE OR REPLACE FUNCTION ARC_SaveStage(p_StageID integer, p_ProcessID integer, p_Name varchar, p_Code varchar, p_StatusText varchar,
+  p_StageType integer, p_ResponsibleParty integer, p_SendEmail boolean, p_EmailOnArrival boolean, p_EmailOnCompletion boolean,
+  p_SendLetter boolean, p_LetterOnArrival boolean, p_LetterOnCompletion boolean, p_CriticalPath boolean, p_Instructions text,
+  p_InternalNotes text, p_BoardOK boolean, p_MgmtCoApproval boolean, p_BoardApproval boolean, p_BoardVoting boolean,
+  p_ARCApproval boolean, p_ARCVoting boolean, p_Duration integer, p_ExpiryAction integer, p_ApproveNextStageID integer,
+  p_RejectNextStageID integer, p_OtherStages text, p_SendExpiryWarnings boolean, p_Warning1 boolean, p_Warning1Days integer,
+  p_Warning2 boolean, p_Warning2Days integer, p_Warning3 boolean, p_Warning3Days integer, p_AllowHold boolean,
+  p_DefaultStatusID integer, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_StageID, 0) <= 0 THEN
+    INSERT INTO ARC_Stages (ProcessID, CreatedBy) VALUES (p_ProcessID, p_UserID) RETURNING StageID INTO NewID;
+  ELSE
+    NewID := p_StageID;
+  END IF;
+  UPDATE ARC_Stages SET ProcessID = p_ProcessID, Name = p_Name, Code = p_Code, StatusText = p_StatusText, StageType = p_StageType,
+    ResponsibleParty = p_ResponsibleParty, SendEmail = coalesce(p_SendEmail, false), EmailOnArrival = coalesce(p_EmailOnArrival, false),
+    EmailOnDeparture = coalesce(p_EmailOnCompletion, false), SendLetter = coalesce(p_SendLetter, false),
+    LetterOnArrival = coalesce(p_LetterOnArrival, false), LetterOnDeparture = coalesce(p_LetterOnCompletion, false),
+    CriticalPath = coalesce(p_CriticalPath, false), Instructions = p_Instructions, InternalNotes = p_InternalNotes,
+    BoardOK = coalesce(p_BoardOK, false), MgmtCoApproval = coalesce(p_MgmtCoApproval, false), BoardApproval = coalesce(p_BoardApproval, false),
+    BoardVoting = coalesce(p_BoardVoting, false), ARCApproval = coalesce(p_ARCApproval, false), ARCVoting = coalesce(p_ARCVoting, false),
+    Duration = p_Duration, ExpiryAction = p_ExpiryAction, ApproveNextStageID = p_ApproveNextStageID, RejectNextStageID = p_RejectNextStageID,
+    OtherStages = p_OtherStages, SendExpiryWarnings = coalesce(p_SendExpiryWarnings, false), Warning1 = coalesce(p_Warning1, false),
+    Warning1Days = p_Warning1Days, Warning2 = coalesce(p_Warning2, false), Warning2Days = p_Warning2Days, Warning3 = coalesce(p_Warning3, false),
+    Warning3Days = p_Warning3Days, AllowHold = coalesce(p_AllowHold, false), DefaultStatusID = p_DefaultStatusID
+  WHERE StageID = NewID;
+END $$;

@@ -40,3 +40,32 @@ CREATE TABLE IF NOT EXISTS AlertParameters (
   Display boolean NOT NULL DEFAULT false,
   CreatedBy integer
 );
+
+-- Master architectural processes (062_Architectural: ARC_SaveProcess, ARC_LoadProcesses; deleted by flag).
+CREATE TABLE IF NOT EXISTS ARC_Processes (
+  ProcessID serial PRIMARY KEY,
+  Name varchar(50),
+  CreatedBy integer,
+  LastModified timestamp,
+  ModifiedBy integer,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+-- Kinds of architectural submission (frmProcesses adds, renames and flags them).
+CREATE TABLE IF NOT EXISTS ARC_SubmissionTypes (
+  ID serial PRIMARY KEY,
+  SubmissionType varchar(100),
+  Description text,
+  CreatedBy integer,
+  LastModified timestamp,
+  ModifiedBy integer,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+-- The submission kinds a process serves, for every association (ClientID 0) or one.
+CREATE TABLE IF NOT EXISTS ARC_LinkProcessToSubmissionType (
+  ID serial PRIMARY KEY,
+  ProcessID integer,
+  ClientID integer NOT NULL DEFAULT 0,
+  SubmissionTypeID integer
+);
