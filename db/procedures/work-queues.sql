@@ -599,3 +599,108 @@ BEGIN
     Warning3Days = p_Warning3Days, AllowHold = coalesce(p_AllowHold, false), DefaultStatusID = p_DefaultStatusID
   WHERE StageID = NewID;
 END $$;
+
+-- Stage.LoadFees: "EXEC ARC_LoadFees <StageID>" -> the stage's fees with their kind's name (FeeTypeString).
+CREATE OR REPLACE FUNCTION ARC_LoadFees(p_StageID integer)
+RETURNS TABLE (FeeID integer, StageID integer, ProcessID integer, ClientID integer, FeeType integer, FeeTypeString varchar, Description text,
+  Amount numeric(19,4), RefundableDeposit boolean, PostingCodeID integer, TAcctID integer, SubmissionTypes text)
+LANGUAGE sql STABLE AS $$
+  SELECT f.FeeID, f.StageID, f.ProcessID, f.ClientID, f.FeeType, t.FeeType, f.Description, f.Amount, f.RefundableDeposit, f.PostingCodeID,
+         f.TAcctID, f.SubmissionTypes
+  FROM ARC_Fees f LEFT JOIN ARC_FeeTypes t ON t.FeeTypeID = f.FeeType
+  WHERE f.StageID = $1 AND NOT f.IsDeleted ORDER BY f.FeeID
+$$;
+
+-- Fee.Save: "ARC_SaveFee" (@NewID out) adds or changes a stage fee.
+CREATE OR REPLACE FUNCTION ARC_SaveFee(p_FeeID integer, p_StageID integer, p_ProcessID integer, p_ClientID integer, p_FeeType integer,
+  p_Description text, p_Amount numeric, p_RefundableDeposit boolean, p_PostingCodeID integer, p_TAcctID integer, p_SubmissionTypes text,
+  p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_FeeID, 0) > 0 THEN
+    UPDATE ARC_Fees SET StageID = p_StageID, ProcessID = p_ProcessID, ClientID = coalesce(p_ClientID, 0), FeeType = p_FeeType,
+      Description = p_Description, Amount = p_Amount, RefundableDeposit = coalesce(p_RefundableDeposit, false), PostingCodeID = p_PostingCodeID,
+      TAcctID = p_TAcctID, SubmissionTypes = p_SubmissionTypes, LastModified = now()::timestamp, ModifiedBy = p_UserID
+    WHERE FeeID = p_FeeID;
+    NewID := p_FeeID;
+  ELSE
+    INSERT INTO ARC_Fees (StageID, ProcessID, ClientID, FeeType, Description, Amount, RefundableDeposit, PostingCodeID, TAcctID, SubmissionTypes, CreatedBy)
+    VALUES (p_StageID, p_ProcessID, coalesce(p_ClientID, 0), p_FeeType, p_Description, p_Amount, coalesce(p_RefundableDeposit, false),
+      p_PostingCodeID, p_TAcctID, p_SubmissionTypes, p_UserID)
+    RETURNING FeeID INTO NewID;
+  END IF;
+END $$;
+
+-- Stage.LoadDocuments: "EXEC ARC_LoadStageDocuments <StageID>, <ClientID>" -> the stage's documents for every
+-- association and for this one.
+CREATE OR REPLACE FUNCTION ARC_LoadStageDocuments(p_StageID integer, p_ClientID integer) RETURNS SETOF ARC_StageDocuments
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ARC_StageDocuments d WHERE d.StageID = $1 AND d.ClientID IN (0, coalesce($2, 0)) AND NOT d.IsDeleted ORDER BY d.ClientID, d.StageDocumentID
+$$;
+
+-- ARC_StageDocument.Save: "ARC_SaveStageDocument" (@NewID out) adds or changes a stage document.
+CREATE OR REPLACE FUNCTION ARC_SaveStageDocument(p_StageDocumentID integer, p_StageID integer, p_ProcessID integer, p_ClientID integer,
+  p_SubmissionTypeID integer, p_DocumentID integer, p_Name varchar, p_Type integer, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_StageDocumentID, 0) > 0 THEN
+    UPDATE ARC_StageDocuments SET StageID = p_StageID, ProcessID = p_ProcessID, ClientID = coalesce(p_ClientID, 0), SubmissionTypeID = p_SubmissionTypeID,
+      DocumentID = p_DocumentID, Name = p_Name, Type = p_Type, LastModified = now()::timestamp, ModifiedBy = p_UserID
+    WHERE StageDocumentID = p_StageDocumentID;
+    NewID := p_StageDocumentID;
+  ELSE
+    INSERT INTO ARC_StageDocuments (StageID, ProcessID, ClientID, SubmissionTypeID, DocumentID, Name, Type, CreatedBy)
+    VALUES (p_StageID, p_ProcessID, coalesce(p_ClientID, 0), p_SubmissionTypeID, p_DocumentID, p_Name, p_Type, p_UserID)
+    RETURNING StageDocumentID INTO NewID;
+  END IF;
+END $$;
+
+-- Stage.LoadTemplates: "EXEC ARC_LoadStageTemplates <StageID>, <ClientID>" -> the stage's letter templates for every
+-- association and for this one.
+CREATE OR REPLACE FUNCTION ARC_LoadStageTemplates(p_StageID integer, p_ClientID integer) RETURNS SETOF ARC_StageTemplates
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ARC_StageTemplates t WHERE t.StageID = $1 AND t.ClientID IN (0, coalesce($2, 0)) AND NOT t.IsDeleted ORDER BY t.ClientID, t.StageTemplateID
+$$;
+
+-- ARC_StageTemplate.Save: "ARC_SaveStageTemplate" (@NewID out) adds or changes a stage letter template.
+CREATE OR REPLACE FUNCTION ARC_SaveStageTemplate(p_StageTemplateID integer, p_StageID integer, p_ProcessID integer, p_ClientID integer,
+  p_SubmissionTypeID integer, p_TemplateID integer, p_Name varchar, p_Type integer, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_StageTemplateID, 0) > 0 THEN
+    UPDATE ARC_StageTemplates SET StageID = p_StageID, ProcessID = p_ProcessID, ClientID = coalesce(p_ClientID, 0), SubmissionTypeID = p_SubmissionTypeID,
+      TemplateID = p_TemplateID, Name = p_Name, Type = p_Type, LastModified = now()::timestamp, ModifiedBy = p_UserID
+    WHERE StageTemplateID = p_StageTemplateID;
+    NewID := p_StageTemplateID;
+  ELSE
+    INSERT INTO ARC_StageTemplates (StageID, ProcessID, ClientID, SubmissionTypeID, TemplateID, Name, Type, CreatedBy)
+    VALUES (p_StageID, p_ProcessID, coalesce(p_ClientID, 0), p_SubmissionTypeID, p_TemplateID, p_Name, p_Type, p_UserID)
+    RETURNING StageTemplateID INTO NewID;
+  END IF;
+END $$;
+
+-- Stage.LoadChecklistItems: "EXEC ARC_LoadChecklistItems <StageID>, <ClientID>" -> the stage's checklist for every
+-- association and for this one.
+CREATE OR REPLACE FUNCTION ARC_LoadChecklistItems(p_StageID integer, p_ClientID integer) RETURNS SETOF ARC_ChecklistItems
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ARC_ChecklistItems c WHERE c.StageID = $1 AND c.ClientID IN (0, coalesce($2, 0)) AND NOT c.IsDeleted ORDER BY c.ClientID, c.ChecklistItemID
+$$;
+
+-- ARC_ChecklistItem.Save: "ARC_SaveStageChecklistItem" (@NewID out) adds or changes a checklist item.
+CREATE OR REPLACE FUNCTION ARC_SaveStageChecklistItem(p_ChecklistItemID integer, p_StageID integer, p_ProcessID integer, p_ClientID integer,
+  p_SubmissionTypeID integer, p_Name varchar, p_Description text, p_ResponsibleParty integer, p_RequirementType integer, p_UserID integer,
+  OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_ChecklistItemID, 0) > 0 THEN
+    UPDATE ARC_ChecklistItems SET StageID = p_StageID, ProcessID = p_ProcessID, ClientID = coalesce(p_ClientID, 0), SubmissionTypeID = p_SubmissionTypeID,
+      Name = p_Name, Description = p_Description, ResponsibleParty = p_ResponsibleParty, RequirementType = p_RequirementType,
+      LastModified = now()::timestamp, ModifiedBy = p_UserID
+    WHERE ChecklistItemID = p_ChecklistItemID;
+    NewID := p_ChecklistItemID;
+  ELSE
+    INSERT INTO ARC_ChecklistItems (StageID, ProcessID, ClientID, SubmissionTypeID, Name, Description, ResponsibleParty, RequirementType, CreatedBy)
+    VALUES (p_StageID, p_ProcessID, coalesce(p_ClientID, 0), p_SubmissionTypeID, p_Name, p_Description, p_ResponsibleParty, p_RequirementType, p_UserID)
+    RETURNING ChecklistItemID INTO NewID;
+  END IF;
+END $$;

@@ -69,3 +69,75 @@ CREATE TABLE IF NOT EXISTS ARC_LinkProcessToSubmissionType (
   ClientID integer NOT NULL DEFAULT 0,
   SubmissionTypeID integer
 );
+
+-- Kinds of architectural fee (frmStageFee lists them).
+CREATE TABLE IF NOT EXISTS ARC_FeeTypes (
+  FeeTypeID serial PRIMARY KEY,
+  FeeType varchar(100)
+);
+
+-- The fees of a stage (ARC_SaveFee, ARC_LoadFees; deleted by flag).
+CREATE TABLE IF NOT EXISTS ARC_Fees (
+  FeeID serial PRIMARY KEY,
+  StageID integer,
+  ProcessID integer,
+  ClientID integer NOT NULL DEFAULT 0,
+  FeeType integer,
+  Description text,
+  Amount numeric(19,4),
+  RefundableDeposit boolean NOT NULL DEFAULT false,
+  PostingCodeID integer,
+  TAcctID integer,
+  SubmissionTypes text,
+  CreatedBy integer,
+  LastModified timestamp,
+  ModifiedBy integer,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+-- The documents, letter templates and checklist items of a stage, for every association (ClientID 0) or one.
+CREATE TABLE IF NOT EXISTS ARC_StageDocuments (
+  StageDocumentID serial PRIMARY KEY,
+  StageID integer,
+  ProcessID integer,
+  ClientID integer NOT NULL DEFAULT 0,
+  SubmissionTypeID integer,
+  DocumentID integer,
+  Name varchar,
+  Type integer,
+  CreatedBy integer,
+  LastModified timestamp,
+  ModifiedBy integer,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+CREATE TABLE IF NOT EXISTS ARC_StageTemplates (
+  StageTemplateID serial PRIMARY KEY,
+  StageID integer,
+  ProcessID integer,
+  ClientID integer NOT NULL DEFAULT 0,
+  SubmissionTypeID integer,
+  TemplateID integer,
+  Name varchar,
+  Type integer,
+  CreatedBy integer,
+  LastModified timestamp,
+  ModifiedBy integer,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+CREATE TABLE IF NOT EXISTS ARC_ChecklistItems (
+  ChecklistItemID serial PRIMARY KEY,
+  StageID integer,
+  ProcessID integer,
+  ClientID integer NOT NULL DEFAULT 0,
+  SubmissionTypeID integer,
+  Name varchar,
+  Description text,
+  ResponsibleParty integer,
+  RequirementType integer,
+  CreatedBy integer,
+  LastModified timestamp,
+  ModifiedBy integer,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
