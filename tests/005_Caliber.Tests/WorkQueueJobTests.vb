@@ -16,6 +16,7 @@ Public Class WorkQueueJobTests
         SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
         ' The notes part keeps its own data object (a module of the part).
         GetType(Notes.frmNote).Assembly.GetType("Notes.Globals").GetProperty("DT").SetValue(Nothing, mDB.Data)
+        GetType(Architectural.ARCProcessX).Assembly.GetType("Architectural.Globals").GetProperty("DT").SetValue(Nothing, mDB.Data)
     End Sub
 
     Private Shared Function Field(owner As Object, name As String) As Object
@@ -103,6 +104,29 @@ Public Class WorkQueueJobTests
                         Assert.True(CBool(GetType(Tasks.frmTaskViewer).GetMethod("LoadTasks", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, args)), CStr(args(0)))
                         Dim list = CType(Field(f, "mTaskList"), List(Of Tasks.Task))
                         Assert.Contains(list, Function(x) x.TaskID = t.TaskID AndAlso x.TaskName = "Call the roofer")
+                    End Using
+                End Sub)
+    End Sub
+
+    ' Master architectural processes (frmProcesses): a saved process is listed by the form, and its
+    ' saved stage comes back with the process's stages.
+    <Fact>
+    Public Sub ASavedArchitecturalProcess_IsListedWithItsStage()
+        Dim er As String = ""
+        Dim process As New Architectural.ARCProcessX("Fence requests")
+        Assert.True(process.Save(er), er)
+        Assert.True(process.ProcessID > 0)
+        Dim stage As New Architectural.Stage(process.ProcessID) With {.Name = "Committee review", .Duration = 30}
+        Assert.True(stage.Save(er), er)
+        Sta.Run(Sub()
+                    Using f As New Architectural.frmProcesses(0)
+                        GetType(Architectural.frmProcesses).GetMethod("LoadProcesses", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+                        Dim list = CType(f.GetType().GetProperty("lstProcesses", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(f), ControlsLib.TGListBox)
+                        Dim listed = list.Items.Cast(Of SharedObjects.ComboObj).Single(Function(c) c.ID = process.ProcessID)
+                        Dim loaded = CType(listed.Tag, Architectural.ARCProcessX)
+                        Assert.Equal("Fence requests", loaded.Name)
+                        loaded.LoadStages()
+                        Assert.Contains(loaded.Stages, Function(x) x.Name = "Committee review" AndAlso x.Duration = 30)
                     End Using
                 End Sub)
     End Sub
