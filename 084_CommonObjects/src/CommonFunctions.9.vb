@@ -132,7 +132,7 @@ Partial Public Class CommonFunctions
       Dim sql As String
 
       sql = "SELECT SettingValue FROM Settings " _
-          & "WHERE SettingName = " & xNullFunctions.sNull(SettingName)
+          & "WHERE SettingName = " & xNullFunctions.sNull(SettingName, 1)
       DT.SelectScalarString(sql, val, eMsg)
       retval = val
       Return retval

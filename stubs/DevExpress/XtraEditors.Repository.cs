@@ -82,8 +82,10 @@ namespace DevExpress.XtraEditors.Repository
         }
         /// <summary>Creates an editor that uses a copy of these settings.</summary>
         public virtual BaseEdit CreateEditor() => new BaseEdit();
-        public void BeginInit() { }
-        public void EndInit() { }
+        /// <summary>True between the designer's BeginInit and EndInit: the editor raises no value events then.</summary>
+        public bool IsLoading { get; private set; }
+        public void BeginInit() { IsLoading = true; }
+        public void EndInit() { IsLoading = false; }
         public void BeginUpdate() { }
         public void EndUpdate() => OnPropertiesChanged();
     }

@@ -1,6 +1,7 @@
 // Stand-in for DevExpress.XtraEditors.SplitContainerControl: two panels and a movable splitter, built on
 // WinForms' SplitContainer. Horizontal (the default) lays the panels side by side; SplitterPosition is
 // the size of the fixed panel (Panel1 unless FixedPanel is Panel2), kept within the control's size.
+// Panel1 and Panel2 are SplitGroupPanels filling WinForms' panels (the designers cast them to ISupportInitialize).
 using System;
 using System.Windows.Forms;
 
@@ -8,8 +9,16 @@ namespace DevExpress.XtraEditors
 {
     public enum SplitFixedPanel { None, Panel1, Panel2 }
 
+    public class SplitGroupPanel : Panel, System.ComponentModel.ISupportInitialize
+    {
+        public void BeginInit() { }
+        public void EndInit() { }
+    }
+
     public class SplitContainerControl : SplitContainer
     {
+        public new SplitGroupPanel Panel1 { get; } = new SplitGroupPanel { Dock = DockStyle.Fill };
+        public new SplitGroupPanel Panel2 { get; } = new SplitGroupPanel { Dock = DockStyle.Fill };
         private int _position = -1;
         private SplitFixedPanel _fixed = SplitFixedPanel.Panel1;
         private DevExpress.XtraEditors.Controls.BorderStyles _border = DevExpress.XtraEditors.Controls.BorderStyles.Default;
@@ -17,6 +26,8 @@ namespace DevExpress.XtraEditors
         public SplitContainerControl()
         {
             Orientation = Orientation.Vertical;
+            base.Panel1.Controls.Add(Panel1);
+            base.Panel2.Controls.Add(Panel2);
             SplitterMoved += (s, e) => { if (_position >= 0) _position = _fixed == SplitFixedPanel.Panel2 ? Extent - SplitterDistance - SplitterWidth : SplitterDistance; };
         }
 

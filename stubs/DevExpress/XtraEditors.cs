@@ -108,11 +108,13 @@ namespace DevExpress.XtraEditors
         }
         protected virtual void OnEditValueChanging(ChangingEventArgs e)
         {
+            if (properties.IsLoading) return;
             EditValueChanging?.Invoke(this, e);
             properties.RaiseEditValueChanging(this, e);
         }
         protected virtual void OnEditValueChanged()
         {
+            if (properties.IsLoading) return;
             EditValueChanged?.Invoke(this, EventArgs.Empty);
             properties.RaiseEditValueChanged(this, EventArgs.Empty);
         }
@@ -842,6 +844,8 @@ namespace DevExpress.XtraEditors
         FormIconOptions iconOptions;
         public FormIconOptions IconOptions => iconOptions ?? (iconOptions = new FormIconOptions(this));
         public FormBorderEffect FormBorderEffect { get; set; }
+        /// <summary>Declared here as well: Mono's WinForms lacks the .NET 4.7 event (its DPI never changes).</summary>
+        public new event EventHandler DpiChangedBeforeParent;
     }
 
     /// <summary>A user control of the suite; a WinForms UserControl.</summary>

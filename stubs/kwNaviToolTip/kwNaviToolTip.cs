@@ -1,5 +1,5 @@
-// The help-text window that ToolTipFunctions opens, and its Navigator look-up.
-// GetToolTipFromNavi is a plain stand-in for the Navigator help server, which is not to be had here.
+// Stand-in for kwNaviToolTip (the outside library that 009's ToolTipFunctions calls): the help-text window it
+// opens, and its Navigator look-up. GetToolTipFromNavi stands for the Navigator help server, not to be had here.
 using System;
 using System.Diagnostics;
 using System.Drawing;
