@@ -183,7 +183,10 @@ Partial Module Functions
             ' calls because the shared pfc is never reset here.
             Common_Objects.Globals.pfc.AddMemoryFont(fntMemPointer, FontByteArray.Length)
             Dim m_NumFonts As Integer = 1
-            AddFontMemResourceEx(fntMemPointer, FontByteArray.Length, 0, m_NumFonts)
+            Try ' GDI's own call: where gdi32 lacks it (Mono), the font stays in the private collection alone
+                AddFontMemResourceEx(fntMemPointer, FontByteArray.Length, 0, m_NumFonts)
+            Catch ex As TypeLoadException
+            End Try
             Marshal.FreeHGlobal(fntMemPointer)
         Next
 

@@ -34,7 +34,10 @@ Partial Public Class frmCheckLayout
             fonts.AddMemoryFont(FontMemPointer, aFontData.Length)
 
             Dim fontAdd As Integer = 1
-            AddFontMemResourceEx(FontMemPointer, aFontData.Length, 0, fontAdd)
+            Try ' GDI's own call: where gdi32 lacks it (Mono), the font stays in the private collection alone
+                AddFontMemResourceEx(FontMemPointer, aFontData.Length, 0, fontAdd)
+            Catch ex As TypeLoadException
+            End Try
 
             System.Runtime.InteropServices.Marshal.FreeHGlobal(FontMemPointer)
         Next

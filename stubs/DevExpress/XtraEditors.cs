@@ -968,7 +968,9 @@ namespace DevExpress.XtraEditors
         }
         public bool CheckOnClick { get => box.CheckOnClick; set => box.CheckOnClick = value; }
         public bool MultiColumn { get => box.MultiColumn; set => box.MultiColumn = value; }
-        public SelectionMode SelectionMode { get => box.SelectionMode; set => box.SelectionMode = value; }
+        SelectionMode selectionMode = SelectionMode.One;
+        /// <summary>WinForms' checked list selects one item at most: a multiple mode is kept here and selects one there.</summary>
+        public SelectionMode SelectionMode { get => selectionMode; set { selectionMode = value; box.SelectionMode = value == SelectionMode.None ? value : SelectionMode.One; } }
         public int ItemCount => Items.Count;
         public virtual int SelectedIndex { get => box.SelectedIndex; set => box.SelectedIndex = value; }
         public virtual object SelectedItem { get => box.SelectedItem; set => box.SelectedItem = value; }
