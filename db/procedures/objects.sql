@@ -72,7 +72,7 @@ $$;
 
 -- Client.Save (PropertyMaxx): "EXEC GenerateAccountNumbers <ClientID>, 0, 0, 1, 0, 0, 23, <UserID>" gives
 -- each of the client's accounts without a number one: the client code (or ID), the unit number
--- and the account ID, joined by '-' when the client uses a delimiter.
+-- and the account ID, joined by '-' when the client uses a delimiter; the client is marked AccountNumbersRun.
 CREATE OR REPLACE FUNCTION GenerateAccountNumbers(p_ClientID integer, p_GroupID integer, p_UnitID integer, p_OnlyEmpty integer,
   p_Option1 integer, p_Option2 integer, p_MaxLength integer, p_UserID integer) RETURNS void
 LANGUAGE sql AS $$
@@ -81,7 +81,8 @@ LANGUAGE sql AS $$
       || lpad(ua.UnitAccountID::text, greatest(coalesce(c.AccountNumberMinLength, 0), 1), '0'), coalesce(nullif($7, 0), 30))
   FROM Clients c
   WHERE c.ClientID = ua.ClientID AND ua.ClientID = $1 AND ($2 = 0 OR ua.GroupID = $2) AND ($3 = 0 OR ua.UnitID = $3)
-    AND ($4 = 0 OR coalesce(ua.AccountNumber, '') = '')
+    AND ($4 = 0 OR coalesce(ua.AccountNumber, '') = '');
+  UPDATE Clients SET AccountNumbersRun = true WHERE ClientID = $1;
 $$;
 
 -- Client.LoadOwnerOccupiedPercent: the share (0-100) of the client's current owner accounts
@@ -310,7 +311,7 @@ CREATE VIEW PostingCodeDetail AS
   SELECT pc.*,
          (SELECT a.AccountNumber || ' - ' || a.AccountName FROM Accounts a WHERE a.AccountID = pc.DebitGLAcctID) AS DebitGLAcctName,
          (SELECT a.AccountNumber || ' - ' || a.AccountName FROM Accounts a WHERE a.AccountID = pc.CreditGLAcctID) AS CreditGLAcctName,
-         (SELECT cc.Name FROM CostCenters cc WHERE cc.CostCenterID = pc.CostCenterID) AS CostCenterName
+         (SELECT cc.CostCenterName FROM CostCenters cc WHERE cc.CostCenterID = pc.CostCenterID) AS CostCenterName
   FROM PostingCodes pc;
 
 -- Client.LoadPostingCodes and the AR screens: "EXEC LoadPostingCodes <ClientID>" -> the client's codes
@@ -378,6 +379,7 @@ BEGIN
     INSERT INTO Accounts (ClientID, AccountNumber, AccountName, AccountTypeID, AcctCategoryID, DisplayOrder, ParentID, Description, BankID, BankAccountNumber, CheckNumberSeries, StartingCheckNumber, ACHAccount, ShowBankAddress, ShowLocation, ShowFractional, ShowAccountName, UseName, UseOther, OtherName, Inactive, Reserve, TransferToReserve, ACHCompanyIDString, OverrideDigitalSignature, ThresholdAmount)
     VALUES (p_ClientID, p_AccountNumber, p_AccountName, p_AccountTypeID, p_CategoryID, p_DisplayOrder, p_ParentID, p_Description, p_BankID, p_BankAccountNumber, p_CheckNumberSeries, p_StartingCheckNumber, p_ACHAccount, p_ShowBankAddress, p_ShowLocation, p_ShowFractional, p_ShowAccountName, p_UseName, p_UseOther, p_OtherName, p_Inactive, p_Reserve, p_TransferToReserve, p_ACHCompanyIDString, p_OverrideDigitalSignature, p_ThresholdAmount) RETURNING AccountID INTO NewID;
   END IF;
+  UPDATE Accounts SET IsBankLink = coalesce(p_BankID, 0) > 0 WHERE AccountID = NewID;
 END $$;
 
 -- Account.LoadBank and the bank screens: "EXEC LoadBank <BankID>".
@@ -1525,3 +1527,1107 @@ BEGIN
     VALUES (p_itemtype, p_itemid, p_actiontype, p_actiondate, p_persontype, p_personid, p_notes, p_gltransactionid, p_lineitemid, p_newid);
   END IF;
 END $$;
+
+-- ===== Collection loads of the other objects =====
+
+-- ACHDefinition.LoadPaymentPlans: "EXEC LoadACHPaymentPlans <ACHDefinitionID>" -> the definition's plans.
+CREATE OR REPLACE FUNCTION LoadACHPaymentPlans(p_ACHDefinitionID integer) RETURNS TABLE (ACHPaymentPlanID integer, UnitAccountID integer,
+  ACHDefinitionID integer, Name varchar, IsManual boolean, IsActive boolean, StartDate timestamp, EndDate timestamp,
+  ManualAmount numeric, Distribution real, PaymentPlanType integer)
+LANGUAGE sql STABLE AS $$
+  SELECT p.ACHPaymentPlanID, p.UnitAccountID, p.ACHDefinitionID, p.Name::varchar, p.IsManual, p.IsActive, p.StartDate, p.EndDate, p.ManualAmount,
+         p.Distribution::real, p.PaymentPlanType
+  FROM ACHPaymentPlans p WHERE p.ACHDefinitionID = $1 AND NOT p.IsDeleted ORDER BY p.ACHPaymentPlanID
+$$;
+
+-- frmMatchOwner: "EXEC LoadAdvSearchData_Contacts <ClientID>, 1, <UserID>" -> the association's
+-- contacts with their accounts and homes, for the search grid.
+CREATE OR REPLACE FUNCTION LoadAdvSearchData_Contacts(p_ClientID integer, p_Mode integer, p_UserID integer) RETURNS TABLE (
+  ContactID integer, DisplayName varchar, UnitAccountID integer, AccountNumber varchar, UnitID integer, UnitNumber varchar,
+  Address1 varchar, City varchar, State varchar, ZipCode varchar, IsPrimary boolean, IsCurrent boolean, ClientID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT ct.ContactID, ct.DisplayName::varchar, ua.UnitAccountID, ua.AccountNumber::varchar, u.UnitID, u.UnitNumber::varchar,
+         u.Address1::varchar, u.City::varchar, u.State::varchar, u.ZipCode::varchar, l.IsPrimary, ua.IsCurrent, ua.ClientID
+  FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID JOIN UnitAccounts ua ON ua.UnitAccountID = l.UnitAccountID
+  LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  WHERE ua.ClientID = $1 AND NOT ua.IsDeleted AND NOT ct.IsDeleted ORDER BY ct.DisplayName
+$$;
+
+-- frmVendorCredits, frmInvoiceEntry: "LoadAllAssignedClients" (@UserID[, ClientID]) -> the clients the
+-- user may work in (every client not deleted; with a client ID, that one too), with IsRentalClient (the module).
+CREATE OR REPLACE FUNCTION LoadAllAssignedClients(p_UserID integer) RETURNS SETOF ClientDetail
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ClientDetail c WHERE NOT c.IsDeleted ORDER BY c.ClientName
+$$;
+CREATE OR REPLACE FUNCTION LoadAllAssignedClients(p_UserID integer, p_ClientID integer) RETURNS SETOF ClientDetail
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ClientDetail c WHERE NOT c.IsDeleted OR c.ClientID = $2 ORDER BY c.ClientName
+$$;
+
+-- frmResStatementOptions: "EXEC LoadAllClientEquityAccounts <ClientID>" -> the client's equity accounts.
+CREATE OR REPLACE FUNCTION LoadAllClientEquityAccounts(p_ClientID integer) RETURNS SETOF AccountDetail
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM AccountDetail a WHERE a.ClientID = $1 AND NOT a.IsDeleted AND a.AccountType ILIKE '%equity%' ORDER BY a.AccountNumber
+$$;
+
+-- frmGLReportOptions, RptUtil: "EXEC LoadAllReportingGLAccounts <ClientID>" -> the client's accounts, inactive ones too.
+CREATE OR REPLACE FUNCTION LoadAllReportingGLAccounts(p_ClientID integer) RETURNS SETOF AccountDetail
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM AccountDetail a WHERE a.ClientID = $1 AND NOT a.IsDeleted ORDER BY a.AccountNumber
+$$;
+
+-- frmAPDistReportOptions, APDistributionReclassReport: "EXEC LoadAPBankLinkedGLAccounts <ClientID>" ->
+-- the client's accounts linked to a bank.
+CREATE OR REPLACE FUNCTION LoadAPBankLinkedGLAccounts(p_ClientID integer) RETURNS SETOF AccountDetail
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM AccountDetail a WHERE a.ClientID = $1 AND NOT a.IsDeleted AND a.IsBankLink ORDER BY a.AccountNumber
+$$;
+
+-- CommonFunctions.GetBankAccounts: "LoadBankAccountsByBankID" (@in_BankID) -> the accounts kept at the bank.
+CREATE OR REPLACE FUNCTION LoadBankAccountsByBankID(p_BankID integer) RETURNS SETOF AccountDetail
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM AccountDetail a WHERE a.BankID = $1 AND NOT a.IsDeleted ORDER BY a.ClientID, a.AccountNumber
+$$;
+
+-- frmReportGLAccountAndDates, frmDepositEntry: "EXEC LoadBankGLAccounts <ClientID>" -> the client's bank
+-- accounts by display name, with the account its last payment went to.
+CREATE OR REPLACE FUNCTION LoadBankGLAccounts(p_ClientID integer) RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar,
+  AccountDisplayName text, LastPaymentGLAccountID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.AccountNumber::varchar, a.AccountName::varchar, a.AccountNumber || ' - ' || a.AccountName,
+         (SELECT g.AccountID FROM GeneralLedger g JOIN Accounts b ON b.AccountID = g.AccountID AND b.IsBankLink
+          WHERE g.ClientID = $1 AND g.Debit AND NOT g.IsDeleted ORDER BY g.PostingDate DESC, g.GLID DESC LIMIT 1)
+  FROM Accounts a WHERE a.ClientID = $1 AND a.IsBankLink AND NOT a.IsDeleted ORDER BY a.AccountNumber
+$$;
+
+-- frmAlternateStatuses, frmDXUnitAccountEntry: "EXEC LoadAlternateStatuses" -> the statuses in use.
+CREATE OR REPLACE FUNCTION LoadAlternateStatuses() RETURNS SETOF AlternateStatuses
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM AlternateStatuses s WHERE NOT s.IsDeleted ORDER BY s.AlternateStatus
+$$;
+
+-- ARTransaction.LoadPartiallyAppliedAmounts: "EXEC LoadAppliedPaymentsByChargeTransactionID <ARTransactionID>"
+-- -> what was applied to the charge.
+CREATE OR REPLACE FUNCTION LoadAppliedPaymentsByChargeTransactionID(p_ARTransactionID integer) RETURNS SETOF AppliedPayments
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM AppliedPayments ap WHERE ap.ARTransChargeID = $1 AND NOT ap.IsDeleted ORDER BY ap.PostingDate, ap.ID
+$$;
+
+-- frmSelectTypes, frmArchitecturalReportOptions: "LoadArchitecturalTypes" -> ID, ArchitecturalType.
+CREATE OR REPLACE FUNCTION LoadArchitecturalTypes() RETURNS SETOF ArchitecturalTypes
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ArchitecturalTypes t WHERE NOT t.IsDeleted ORDER BY t.ArchitecturalType
+$$;
+
+-- Unit.LoadBillingParameters: "EXEC LoadBillingParametersFromUnitID <UnitID>" -> the home's billing
+-- values (Parameter, ParameterID, ParameterValue): square footage, billing value, ownership shares.
+CREATE OR REPLACE FUNCTION LoadBillingParametersFromUnitID(p_UnitID integer) RETURNS TABLE (ParameterID integer, Parameter text, ParameterValue double precision)
+LANGUAGE sql STABLE AS $$
+  SELECT v.id, v.name, v.val FROM Units u,
+    LATERAL (VALUES (1, 'Billable Square Feet', u.BillableSQFT::float8), (2, 'Billing Value', u.BillingValue::float8),
+                    (3, 'Percent Ownership', u.PercentOwnership::float8), (4, 'Percent Other', u.PercentOther::float8)) AS v(id, name, val)
+  WHERE u.UnitID = $1
+$$;
+
+-- Client.LoadPaymentWorkflowDefinition, frmInvoiceEntry: "EXEC LoadBoardAdvancedOptions <ClientID>".
+CREATE OR REPLACE FUNCTION LoadBoardAdvancedOptions(p_ClientID integer) RETURNS SETOF BoardAdvancedOptions
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM BoardAdvancedOptions b WHERE b.ClientID = $1
+$$;
+
+-- Budget.LoadLines: "EXEC LoadBudgetLines <BudgetID>".
+CREATE OR REPLACE FUNCTION LoadBudgetLines(p_BudgetID integer) RETURNS SETOF BudgetLines
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM BudgetLines b WHERE b.BudgetID = $1 AND NOT b.IsDeleted ORDER BY b.BudgetLineID
+$$;
+
+-- Budget.LoadLines: "EXEC LoadBudgetItemsByBudgetID <BudgetID>" -> the monthly amounts of its lines.
+CREATE OR REPLACE FUNCTION LoadBudgetItemsByBudgetID(p_BudgetID integer) RETURNS SETOF BudgetItems
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM BudgetItems bi WHERE bi.BudgetID = $1 AND NOT bi.IsDeleted ORDER BY bi.BudgetLineID, bi.Month
+$$;
+
+-- frmReportOptionsBudgetSelect, frmMSIBProjection: "EXEC LoadBudgets <ClientID>" -> the client's budgets;
+-- the same call read as a scalar gives the client's fiscal year start month, so that comes first.
+CREATE OR REPLACE FUNCTION LoadBudgets(p_ClientID integer) RETURNS TABLE (FYStartMonth integer, BudgetID integer, Year integer, ClientID integer,
+  Name varchar, Note text, Approved boolean, Locked boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT c.FYStartMonth, b.BudgetID, b.Year, b.ClientID, b.Name::varchar, b.Note::text, b.Approved, b.Locked
+  FROM Budgets b JOIN Clients c ON c.ClientID = b.ClientID WHERE b.ClientID = $1 AND NOT b.IsDeleted ORDER BY b.Year DESC, b.Name
+$$;
+
+-- Bank.LoadBulkSettings, QRGenerator: "LoadBulkSettingByGroupName" (@GroupName).
+CREATE OR REPLACE FUNCTION LoadBulkSettingByGroupName(p_GroupName varchar) RETURNS SETOF BulkSettings
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM BulkSettings b WHERE b.GroupName = $1 AND NOT b.IsDeleted ORDER BY b.SettingName
+$$;
+
+-- Client.LoadRemitAddress: "EXEC LoadClientRemitAddress <ClientID>" -> the client's remit address
+-- (an address of RefType Client = 1).
+CREATE OR REPLACE FUNCTION LoadClientRemitAddress(p_ClientID integer) RETURNS SETOF Addresses
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Addresses a WHERE a.RefType = 1 AND a.RefID = $1 AND NOT a.IsDeleted ORDER BY a.AddressID DESC LIMIT 1
+$$;
+
+-- Phone.Save: "SavePhone" (@NewID out) adds or changes a phone number of an object.
+CREATE OR REPLACE FUNCTION SavePhone(p_PhoneID integer, p_RefType integer, p_RefID integer, p_PhoneType integer, p_AreaCode varchar, p_Number varchar, p_Extension varchar, p_IsPrimary boolean, p_IsSecondary boolean, p_NameOption integer, p_EmployeeID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_PhoneID, 0) > 0 THEN
+    UPDATE Phones SET RefType = p_RefType, RefID = p_RefID, PhoneType = p_PhoneType, AreaCode = p_AreaCode, Number = p_Number, Extension = p_Extension, IsPrimary = p_IsPrimary, IsSecondary = p_IsSecondary, NameOption = p_NameOption WHERE PhoneID = p_PhoneID;
+    NewID := p_PhoneID;
+  ELSE
+    INSERT INTO Phones (RefType, RefID, PhoneType, AreaCode, Number, Extension, IsPrimary, IsSecondary, NameOption)
+    VALUES (p_RefType, p_RefID, p_PhoneType, p_AreaCode, p_Number, p_Extension, p_IsPrimary, p_IsSecondary, p_NameOption) RETURNING PhoneID INTO NewID;
+  END IF;
+END $$;
+
+-- EmailAddress.Save: "SaveEmail" (@NewID out) adds or changes an e-mail address of an object.
+CREATE OR REPLACE FUNCTION SaveEmail(p_EmailID integer, p_RefType integer, p_RefID integer, p_NameOption integer, p_Email varchar, p_EmailType integer, p_IsPrimary boolean, p_IsSecondary boolean, p_UseInMailMatrix boolean, p_EmployeeID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_EmailID, 0) > 0 THEN
+    UPDATE Emails SET RefType = p_RefType, RefID = p_RefID, NameOption = p_NameOption, Email = p_Email, EmailType = p_EmailType, IsPrimary = p_IsPrimary, IsSecondary = p_IsSecondary, UseInMailMatrix = p_UseInMailMatrix WHERE EmailID = p_EmailID;
+    NewID := p_EmailID;
+  ELSE
+    INSERT INTO Emails (RefType, RefID, NameOption, Email, EmailType, IsPrimary, IsSecondary, UseInMailMatrix)
+    VALUES (p_RefType, p_RefID, p_NameOption, p_Email, p_EmailType, p_IsPrimary, p_IsSecondary, p_UseInMailMatrix) RETURNING EmailID INTO NewID;
+  END IF;
+END $$;
+
+-- ClientContactXXX.LoadPhones, Contact: "EXEC LoadPhones <RefType>, <RefID>" -> the object's phones.
+CREATE OR REPLACE FUNCTION LoadPhones(p_RefType integer, p_RefID integer) RETURNS SETOF Phones
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Phones p WHERE p.RefType = $1 AND p.RefID = $2 AND NOT p.IsDeleted ORDER BY p.IsPrimary DESC, p.PhoneID
+$$;
+
+-- ClientContactXXX.LoadEmailAddresses, LeaseProfile: "EXEC LoadEmails <RefType>, <RefID>" -> the object's e-mail addresses.
+CREATE OR REPLACE FUNCTION LoadEmails(p_RefType integer, p_RefID integer) RETURNS SETOF Emails
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Emails e WHERE e.RefType = $1 AND e.RefID = $2 AND NOT e.IsDeleted ORDER BY e.IsPrimary DESC, e.EmailID
+$$;
+
+-- frmOutputLedgers, frmHomeownerActivityReportOpts: "EXEC LoadClientTransactionAccounts <ClientID>" -> the
+-- transaction accounts with the client's link (LinkIsDeleted, IsDefault) and how many entries use each.
+CREATE OR REPLACE FUNCTION LoadClientTransactionAccounts(p_ClientID integer) RETURNS TABLE (TAcctID integer, TAcctName varchar, Description text,
+  DefaultLinkToClient boolean, InterestBearing boolean, Interest numeric, ACHOutputAccount boolean, SecDeposit boolean, IsCorpAcctTA boolean,
+  IsDefault boolean, LinkIsDeleted boolean, TransCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT t.TAcctID, t.TAcctName::varchar, t.Description::text, t.DefaultLinkToClient, t.InterestBearing, t.Interest, t.ACHOutputAccount, t.SecDeposit,
+         t.IsCorpAcctTA, coalesce(l.IsDefault, false), l.IsDeleted,
+         (SELECT count(*)::integer FROM ARTransactions a WHERE a.ClientID = $1 AND a.TAcctID = t.TAcctID AND NOT a.IsDeleted)
+  FROM TransactionAccounts t JOIN LinkClientToTransactionAccount l ON l.TAcctID = t.TAcctID AND l.ClientID = $1
+  WHERE NOT t.IsDeleted ORDER BY t.TAcctName
+$$;
+
+-- frmTransactionAccounts and the settings: "LoadTransactionAccounts" -> every transaction account.
+CREATE OR REPLACE FUNCTION LoadTransactionAccounts() RETURNS SETOF TransactionAccounts
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM TransactionAccounts t WHERE NOT t.IsDeleted ORDER BY t.TAcctName
+$$;
+
+-- Client.LoadWebSettings: "EXEC LoadClientWebSetting <ClientID>" -> the web settings of each user type.
+CREATE OR REPLACE FUNCTION LoadClientWebSetting(p_ClientID integer) RETURNS SETOF ClientWebSettings
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ClientWebSettings w WHERE w.ClientID = $1 ORDER BY w.UserType
+$$;
+
+-- Group.LoadColorBitmasks: "EXEC LoadColorBitmasksForGroup <GroupID>" -> the group's homes (RefType Unit = 3)
+-- with their violation and maintenance color bits.
+CREATE OR REPLACE FUNCTION LoadColorBitmasksForGroup(p_GroupID integer) RETURNS TABLE (RefType integer, RefID integer, ViolationBitmask integer, MaintenanceBitmask integer)
+LANGUAGE sql STABLE AS $$
+  SELECT 3, u.UnitID, coalesce(u.ViolationBitmask, 0), coalesce(u.MaintenanceBitmask, 0) FROM Units u WHERE u.GroupID = $1 AND NOT u.IsDeleted
+$$;
+
+-- frmReclassExpense, frmVendorCredit: "EXEC LoadCostCenters <ClientID>" -> the client's cost centers.
+CREATE OR REPLACE FUNCTION LoadCostCenters(p_ClientID integer) RETURNS SETOF CostCenters
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM CostCenters c WHERE c.ClientID = $1 AND NOT c.IsDeleted ORDER BY c.CostCenterNumber, c.CostCenterName
+$$;
+
+-- CouponSetting.LoadLayoutItems: "EXEC LoadCouponLayoutItems <CouponSettingID>".
+CREATE OR REPLACE FUNCTION LoadCouponLayoutItems(p_CouponSettingID integer) RETURNS SETOF CouponLayoutItems
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM CouponLayoutItems c WHERE c.CouponSettingID = $1 AND NOT c.IsDeleted ORDER BY c.CouponLayoutID
+$$;
+
+-- frmCustomOutputs, Globals: "LoadCustomFileOutputs" (@OutputType) -> the custom file formats of the kind.
+CREATE OR REPLACE FUNCTION LoadCustomFileOutputs(p_OutputType integer) RETURNS SETOF CustomFileOutputs
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM CustomFileOutputs c WHERE c.OutputType = $1 AND NOT c.IsDeleted ORDER BY c.OutputName
+$$;
+
+-- ClientDelinquency, frmRentalUnitTransactionAccount: "EXEC LoadDelinquencyProcess <ProcessID>".
+CREATE OR REPLACE FUNCTION LoadDelinquencyProcess(p_ProcessID integer) RETURNS SETOF DelinquencyProcesses
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM DelinquencyProcesses p WHERE p.ProcessID = $1
+$$;
+
+-- DelinquencyProcess.LoadStages: "EXEC LoadDelinquencyStages <ProcessID>" -> the process's stages in order.
+CREATE OR REPLACE FUNCTION LoadDelinquencyStages(p_ProcessID integer) RETURNS SETOF DelinquencyStages
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM DelinquencyStages s WHERE s.ProcessID = $1 AND NOT s.IsDeleted ORDER BY s.DisplayOrder
+$$;
+
+-- DelinquencyProcess, DelinquencyProcessing: "EXEC LoadClientDelinquencyStages <ClientID>" -> the stages
+-- with the client's overrides (Excluded...).
+CREATE OR REPLACE FUNCTION LoadClientDelinquencyStages(p_ClientID integer) RETURNS TABLE (StageID integer, ProcessID integer, StageName varchar,
+  DisplayOrder integer, ClientID integer, OverrideID integer, Excluded boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT s.StageID, s.ProcessID, s.StageName::varchar, s.DisplayOrder, $1, o.OverrideID, coalesce(o.Excluded, false)
+  FROM DelinquencyStages s LEFT JOIN DelinquencyOverrides o ON o.StageID = s.StageID AND o.ClientID = $1 AND NOT o.IsDeleted
+  WHERE NOT s.IsDeleted ORDER BY s.ProcessID, s.DisplayOrder
+$$;
+
+-- DelinquencyProcess: "EXEC LoadDelinquencyStageFees <ProcessID>, <ClientID>" -> the fees of the process's
+-- stages with their fee type names.
+CREATE OR REPLACE FUNCTION LoadDelinquencyStageFees(p_ProcessID integer, p_ClientID integer) RETURNS TABLE (FeeID integer, StageID integer,
+  ProcessID integer, Description varchar, Amount numeric, Percentage boolean, PercentageAmount numeric, FeeTypeID integer, FeeTypeName varchar,
+  OptionalItem boolean, PostingCodeID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT f.FeeID, f.StageID, f.ProcessID, f.Description::varchar, f.Amount, f.Percentage, f.PercentageAmount, f.FeeTypeID,
+         (SELECT t.FeeTypeName::varchar FROM DelinquencyFeeTypes t WHERE t.FeeTypeID = f.FeeTypeID), f.OptionalItem, f.PostingCodeID
+  FROM DelinquencyStageFees f WHERE f.ProcessID = $1 AND NOT f.IsDeleted ORDER BY f.StageID, f.FeeID
+$$;
+
+-- DelinquencyProcess: "EXEC LoadDelinquencyStageFeesWithOverride <ProcessID>, <ClientID>" -> the fees with the
+-- client's overrides applied (Amount, Included), the fee's own amount as OriginalAmount.
+CREATE OR REPLACE FUNCTION LoadDelinquencyStageFeesWithOverride(p_ProcessID integer, p_ClientID integer) RETURNS TABLE (FeeID integer, StageID integer,
+  ProcessID integer, Description varchar, Amount numeric, Percentage boolean, PercentageAmount numeric, FeeTypeID integer, FeeTypeName varchar,
+  OptionalItem boolean, PostingCodeID integer, OriginalAmount numeric, Included boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT f.FeeID, f.StageID, f.ProcessID, f.Description::varchar, coalesce(o.Amount, f.Amount), f.Percentage, f.PercentageAmount, f.FeeTypeID,
+         (SELECT t.FeeTypeName::varchar FROM DelinquencyFeeTypes t WHERE t.FeeTypeID = f.FeeTypeID), f.OptionalItem, f.PostingCodeID,
+         f.Amount, coalesce(o.Included, true)
+  FROM DelinquencyStageFees f
+  LEFT JOIN DelinquencyStageFeeOverrides o ON o.FeeID = f.FeeID AND o.ClientID = $2 AND NOT o.IsDeleted
+  WHERE f.ProcessID = $1 AND NOT f.IsDeleted ORDER BY f.StageID, f.FeeID
+$$;
+
+-- Deposit.LoadItems: "EXEC LoadDepositItems <DepositID>".
+CREATE OR REPLACE FUNCTION LoadDepositItems(p_DepositID integer) RETURNS SETOF DepositItems
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM DepositItems d WHERE d.DepositID = $1 AND NOT d.IsDeleted ORDER BY d.DepositItemID
+$$;
+
+-- ucDXDocuments, LoadFunctionsData: "LoadDocuments" (@ItemType, @ItemID) -> the object's documents.
+CREATE OR REPLACE FUNCTION LoadDocuments(p_ItemType integer, p_ItemID integer) RETURNS SETOF Documents
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Documents d WHERE d.ItemType = $1 AND d.ItemID = $2 AND NOT d.IsDeleted ORDER BY d.DisplayOrder, d.DocumentID
+$$;
+
+-- UnitAccount.LoadEmergencyContacts: "EXEC LoadEmergencyContacts <UnitAccountID>".
+CREATE OR REPLACE FUNCTION LoadEmergencyContacts(p_UnitAccountID integer) RETURNS SETOF EmergencyContacts
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM EmergencyContacts e WHERE e.UnitAccountID = $1 AND NOT e.IsDeleted ORDER BY e.DisplayOrder, e.ECID
+$$;
+
+-- UnitAccount.LoadAccountExceptions, ucLateFeeExceptions: "EXEC LoadLateFeeExceptions2 <UnitAccountID>" ->
+-- the account's late fee exceptions (ID, ExceptionType, EndDate, Reason, Delinquency, Interest).
+CREATE OR REPLACE FUNCTION LoadLateFeeExceptions2(p_UnitAccountID integer) RETURNS TABLE (ID integer, ExceptionType integer, UnitAccountID integer,
+  StartDate timestamp, EndDate timestamp, Reason varchar, Delinquency boolean, Interest boolean, LateFee boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT e.ExceptionID, e.ExceptionType, e.UnitAccountID, e.StartDate, e.EndDate, e.Reason::varchar, e.Delinquency, e.Interest, e.LateFee
+  FROM LateFeeExceptions e WHERE e.UnitAccountID = $1 AND NOT e.IsDeleted ORDER BY e.EndDate DESC NULLS FIRST, e.ExceptionID
+$$;
+
+-- UnitAccount.LoadAccountExceptions: "EXEC LoadExceptionLinks <UnitAccountID>" -> the billing records each
+-- of the account's exceptions covers.
+CREATE OR REPLACE FUNCTION LoadExceptionLinks(p_UnitAccountID integer) RETURNS TABLE (ExceptionID integer, BillingRecordID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT l.ExceptionID, l.BillingRecordID FROM ExceptionBRLinks l JOIN LateFeeExceptions e ON e.ExceptionID = l.ExceptionID
+  WHERE e.UnitAccountID = $1 AND NOT e.IsDeleted
+$$;
+
+-- AccountException.Save: "SaveLateFeeException" (@NewID out) adds or changes a late fee exception.
+CREATE OR REPLACE FUNCTION SaveLateFeeException(p_ID integer, p_ExceptionType integer, p_UnitAccountID integer, p_EndDate timestamp, p_Reason varchar,
+  p_Delinquency boolean, p_Interest boolean, p_IsDeleted boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_ID, 0) > 0 THEN
+    UPDATE LateFeeExceptions SET ExceptionType = p_ExceptionType, UnitAccountID = p_UnitAccountID, EndDate = p_EndDate, Reason = p_Reason,
+           Delinquency = p_Delinquency, Interest = p_Interest, IsDeleted = coalesce(p_IsDeleted, false) WHERE ExceptionID = p_ID;
+    NewID := p_ID;
+  ELSE
+    INSERT INTO LateFeeExceptions (ExceptionType, UnitAccountID, StartDate, EndDate, Reason, Delinquency, Interest, CreatedBy, IsDeleted)
+    VALUES (p_ExceptionType, p_UnitAccountID, LOCALTIMESTAMP, p_EndDate, p_Reason, p_Delinquency, p_Interest, p_UserID, coalesce(p_IsDeleted, false))
+    RETURNING ExceptionID INTO NewID;
+  END IF;
+END $$;
+
+-- AccountException.Save: "ClearExceptionBRLink" (@ExceptionID) before its billing records are linked again.
+CREATE OR REPLACE FUNCTION ClearExceptionBRLink(p_ExceptionID integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM ExceptionBRLinks WHERE ExceptionID = $1
+$$;
+
+-- AccountException.Save: "SaveExceptionBRLink" (@ExceptionID, @BillingRecordID) links a billing record.
+CREATE OR REPLACE FUNCTION SaveExceptionBRLink(p_ExceptionID integer, p_BillingRecordID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO ExceptionBRLinks (ExceptionID, BillingRecordID) VALUES ($1, $2)
+$$;
+
+-- Violation.LoadFines: "EXEC LoadFines <ViolationID>".
+CREATE OR REPLACE FUNCTION LoadFines(p_ViolationID integer) RETURNS SETOF Fines
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Fines f WHERE f.ViolationID = $1 AND NOT f.IsDeleted ORDER BY f.FineDate, f.FineID
+$$;
+
+-- Violation.LoadHearings: "EXEC LoadHearings <ViolationID>".
+CREATE OR REPLACE FUNCTION LoadHearings(p_ViolationID integer) RETURNS SETOF Hearings
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Hearings h WHERE h.ViolationID = $1 AND NOT h.IsDeleted ORDER BY h.HearingDate, h.HearingID
+$$;
+
+-- Group.Reload: "EXEC LoadGroupFromGroupID <GroupID>".
+CREATE OR REPLACE FUNCTION LoadGroupFromGroupID(p_GroupID integer) RETURNS SETOF Groups
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Groups g WHERE g.GroupID = $1
+$$;
+
+-- The maintenance and violation report options: "LoadInspectors" -> the employees who inspect (EmployeeID, FullName).
+CREATE OR REPLACE FUNCTION LoadInspectors() RETURNS TABLE (EmployeeID integer, FullName text, FirstName varchar, LastName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT e.EmployeeID, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')), e.FirstName::varchar, e.LastName::varchar
+  FROM Employees e WHERE NOT e.IsDeleted ORDER BY e.LastName, e.FirstName
+$$;
+
+-- frmMaintenanceReportOptions: "EXEC LoadMaintenanceInspectors <UserID>" -> the inspectors (EmployeeID, FullName).
+CREATE OR REPLACE FUNCTION LoadMaintenanceInspectors(p_UserID integer) RETURNS TABLE (EmployeeID integer, FullName text)
+LANGUAGE sql STABLE AS $$
+  SELECT e.EmployeeID, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')) FROM Employees e WHERE NOT e.IsDeleted ORDER BY 2
+$$;
+
+-- frmMaintenanceReportOptions: "EXEC LoadMaintenanceCompanyEmployees" -> ID, Name of the company's employees.
+CREATE OR REPLACE FUNCTION LoadMaintenanceCompanyEmployees() RETURNS TABLE (ID integer, Name text)
+LANGUAGE sql STABLE AS $$
+  SELECT e.EmployeeID, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')) FROM Employees e WHERE NOT e.IsDeleted ORDER BY 2
+$$;
+
+-- Group.LoadProblems: "EXEC LoadMaintenanceProblems <RefID>, <RefType>" -> the object's maintenance problems
+-- (a group: those of the group).
+CREATE OR REPLACE FUNCTION LoadMaintenanceProblems(p_RefID integer, p_RefType integer) RETURNS SETOF MaintenanceProblems
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM MaintenanceProblems m WHERE NOT m.IsDeleted AND ((m.RefType = $2 AND m.RefID = $1) OR ($2 = 2 AND m.GroupID = $1))
+  ORDER BY m.ProblemDate DESC, m.ProblemID
+$$;
+
+-- The report options: "EXEC LoadMasterKBCategories <KBCatType>" -> CategoryName, KBCatID of the kind.
+CREATE OR REPLACE FUNCTION LoadMasterKBCategories(p_KBCatType integer) RETURNS SETOF KBCategories
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM KBCategories k WHERE k.KBCatType = $1 AND NOT coalesce(k.IsDeleted, false) ORDER BY k.CategoryName
+$$;
+
+-- The report options: "EXEC LoadMasterKBItems <KBCatID>" -> ItemName, KBItemID of the category.
+CREATE OR REPLACE FUNCTION LoadMasterKBItems(p_KBCatID integer) RETURNS SETOF KBItems
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM KBItems k WHERE k.KBCatID = $1 AND NOT coalesce(k.IsDeleted, false) ORDER BY k.ItemName
+$$;
+
+-- DelinquencyFee.Save: "SaveDelinquencyStageFee" (@NewID out) adds or changes a fee of a delinquency stage.
+CREATE OR REPLACE FUNCTION SaveDelinquencyStageFee(p_FeeID integer, p_StageID integer, p_ProcessID integer, p_Description varchar, p_Amount numeric, p_Percentage boolean, p_PercentageAmount numeric, p_FeeTypeID integer, p_OptionalItem boolean, p_IsDeleted boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_FeeID, 0) > 0 THEN
+    UPDATE DelinquencyStageFees SET StageID = p_StageID, ProcessID = p_ProcessID, Description = p_Description, Amount = p_Amount, Percentage = p_Percentage, PercentageAmount = p_PercentageAmount, FeeTypeID = p_FeeTypeID, OptionalItem = p_OptionalItem, IsDeleted = p_IsDeleted WHERE FeeID = p_FeeID;
+    NewID := p_FeeID;
+  ELSE
+    INSERT INTO DelinquencyStageFees (StageID, ProcessID, Description, Amount, Percentage, PercentageAmount, FeeTypeID, OptionalItem, IsDeleted)
+    VALUES (p_StageID, p_ProcessID, p_Description, p_Amount, p_Percentage, p_PercentageAmount, p_FeeTypeID, p_OptionalItem, p_IsDeleted) RETURNING FeeID INTO NewID;
+  END IF;
+END $$;
+
+-- AutoRec: "saveautorecitem" adds or changes a row of AutoRecItems.
+CREATE OR REPLACE FUNCTION saveautorecitem(p_clientid integer, p_accountid integer, p_itemtype integer, p_checknumber varchar, p_checkamount numeric, p_cleareddate timestamp, p_description varchar, p_refnumber varchar, p_trancode varchar, p_isinterest boolean, p_isfee boolean, p_enddate timestamp, p_userid integer) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  INSERT INTO AutoRecItems (ClientID, AccountID, ItemType, CheckNumber, CheckAmount, ClearedDate, Description, RefNumber, TranCode, IsInterest, IsFee, EndDate)
+  VALUES (p_clientid, p_accountid, p_itemtype, p_checknumber, p_checkamount, p_cleareddate, p_description, p_refnumber, p_trancode, p_isinterest, p_isfee, p_enddate);
+END $$;
+
+-- CaliberWebSettings: "savecaliberwebclientsettings" (@NewID out) adds or changes a row of CaliberWebSettings.
+CREATE OR REPLACE FUNCTION savecaliberwebclientsettings(p_settingid integer, p_clientid integer, p_clientcontacts boolean, p_contacts boolean, p_cccompliance boolean, p_ccdelinquency boolean, p_ccarchitectural boolean, p_ccdocuments boolean, p_ccinvoices boolean, p_ccmaintenance boolean, p_ccnotifications boolean, p_ccservicerequest boolean, p_ccprofile boolean, p_ccweblinks boolean, p_cachsetup boolean, p_cachnotice text, p_achallowdistribution boolean, p_achallowmanualamount boolean, p_caccounting boolean, p_ccompliance boolean, p_carchitectural boolean, p_carchitecturalnotify boolean, p_cdocuments boolean, p_cmaintenance boolean, p_cnotifications boolean, p_cservicerequest boolean, p_cprofile boolean, p_cprofilemailingaddress boolean, p_cprofiledisplayname boolean, p_cweblinks boolean, p_showfullscreen boolean, p_allowaddresscreateaccount boolean, p_launchinnewwindow boolean, p_viewallinvoices boolean, p_viewinvoicestatus boolean, p_currentpastdays integer, p_paidpastdays integer, p_rejectedpastdays integer, p_providecheckimage boolean, p_providestubimage boolean, p_sendemail boolean, p_emailmanager boolean, p_emailother boolean, p_email text, p_paymentproviderid integer, p_paymentprovideroptions text, p_useunitaddress boolean, p_alphaorder boolean, p_hidemailmatrix boolean, p_employeeid integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_settingid, 0) > 0 THEN
+    UPDATE CaliberWebSettings SET ClientID = p_clientid, ClientContacts = p_clientcontacts, Contacts = p_contacts, CCCompliance = p_cccompliance, CCDelinquency = p_ccdelinquency, CCArchitectural = p_ccarchitectural, CCDocuments = p_ccdocuments, CCInvoices = p_ccinvoices, CCMaintenance = p_ccmaintenance, CCNotifications = p_ccnotifications, CCServiceRequest = p_ccservicerequest, CCProfile = p_ccprofile, CCWebLinks = p_ccweblinks, CACHSetup = p_cachsetup, CACHNotice = p_cachnotice, ACHAllowDistribution = p_achallowdistribution, ACHAllowManualAmount = p_achallowmanualamount, CAccounting = p_caccounting, CCompliance = p_ccompliance, CArchitectural = p_carchitectural, CArchitecturalNotify = p_carchitecturalnotify, CDocuments = p_cdocuments, CMaintenance = p_cmaintenance, CNotifications = p_cnotifications, CServiceRequest = p_cservicerequest, CProfile = p_cprofile, CProfileMailingAddress = p_cprofilemailingaddress, CProfileDisplayName = p_cprofiledisplayname, CWebLinks = p_cweblinks, ShowFullScreen = p_showfullscreen, AllowAddressCreateAccount = p_allowaddresscreateaccount, LaunchInNewWindow = p_launchinnewwindow, ViewAllInvoices = p_viewallinvoices, ViewInvoiceStatus = p_viewinvoicestatus, CurrentPastDays = p_currentpastdays, PaidPastDays = p_paidpastdays, RejectedPastDays = p_rejectedpastdays, ProvideCheckImage = p_providecheckimage, ProvideStubImage = p_providestubimage, SendEmail = p_sendemail, EmailManager = p_emailmanager, EmailOther = p_emailother, Email = p_email, PaymentProviderID = p_paymentproviderid, PaymentProviderOptions = p_paymentprovideroptions, UseUnitAddress = p_useunitaddress, AlphaOrder = p_alphaorder, HideMailMatrix = p_hidemailmatrix WHERE SettingID = p_settingid;
+    NewID := p_settingid;
+  ELSE
+    INSERT INTO CaliberWebSettings (ClientID, ClientContacts, Contacts, CCCompliance, CCDelinquency, CCArchitectural, CCDocuments, CCInvoices, CCMaintenance, CCNotifications, CCServiceRequest, CCProfile, CCWebLinks, CACHSetup, CACHNotice, ACHAllowDistribution, ACHAllowManualAmount, CAccounting, CCompliance, CArchitectural, CArchitecturalNotify, CDocuments, CMaintenance, CNotifications, CServiceRequest, CProfile, CProfileMailingAddress, CProfileDisplayName, CWebLinks, ShowFullScreen, AllowAddressCreateAccount, LaunchInNewWindow, ViewAllInvoices, ViewInvoiceStatus, CurrentPastDays, PaidPastDays, RejectedPastDays, ProvideCheckImage, ProvideStubImage, SendEmail, EmailManager, EmailOther, Email, PaymentProviderID, PaymentProviderOptions, UseUnitAddress, AlphaOrder, HideMailMatrix)
+    VALUES (p_clientid, p_clientcontacts, p_contacts, p_cccompliance, p_ccdelinquency, p_ccarchitectural, p_ccdocuments, p_ccinvoices, p_ccmaintenance, p_ccnotifications, p_ccservicerequest, p_ccprofile, p_ccweblinks, p_cachsetup, p_cachnotice, p_achallowdistribution, p_achallowmanualamount, p_caccounting, p_ccompliance, p_carchitectural, p_carchitecturalnotify, p_cdocuments, p_cmaintenance, p_cnotifications, p_cservicerequest, p_cprofile, p_cprofilemailingaddress, p_cprofiledisplayname, p_cweblinks, p_showfullscreen, p_allowaddresscreateaccount, p_launchinnewwindow, p_viewallinvoices, p_viewinvoicestatus, p_currentpastdays, p_paidpastdays, p_rejectedpastdays, p_providecheckimage, p_providestubimage, p_sendemail, p_emailmanager, p_emailother, p_email, p_paymentproviderid, p_paymentprovideroptions, p_useunitaddress, p_alphaorder, p_hidemailmatrix) RETURNING SettingID INTO NewID;
+  END IF;
+END $$;
+
+-- CaliberWebCCSettings: "savecwcontactgroupsetting" (@NewID out) adds or changes a row of CWContactGroupSettings.
+CREATE OR REPLACE FUNCTION savecwcontactgroupsetting(p_settingid integer, p_clientid integer, p_groupid integer, p_cccompliance boolean, p_ccdelinquency boolean, p_ccarchitectural boolean, p_ccdocuments boolean, p_ccinvoices boolean, p_ccmaintenance boolean, p_ccnotifications boolean, p_ccservicerequest boolean, p_ccprofile boolean, p_ccweblinks boolean, p_viewallinvoices boolean, p_viewinvoicestatus integer, p_currentpastdays integer, p_paidpastdays integer, p_rejectedpastdays integer, p_providecheckimage boolean, p_providestubimage boolean, p_userid integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_settingid, 0) > 0 THEN
+    UPDATE CWContactGroupSettings SET ClientID = p_clientid, GroupID = p_groupid, CCCompliance = p_cccompliance, CCDelinquency = p_ccdelinquency, CCArchitectural = p_ccarchitectural, CCDocuments = p_ccdocuments, CCInvoices = p_ccinvoices, CCMaintenance = p_ccmaintenance, CCNotifications = p_ccnotifications, CCServiceRequest = p_ccservicerequest, CCProfile = p_ccprofile, CCWebLinks = p_ccweblinks, ViewAllInvoices = p_viewallinvoices, ViewInvoiceStatus = p_viewinvoicestatus, CurrentPastDays = p_currentpastdays, PaidPastDays = p_paidpastdays, RejectedPastDays = p_rejectedpastdays, ProvideCheckImage = p_providecheckimage, ProvideStubImage = p_providestubimage WHERE SettingID = p_settingid;
+    NewID := p_settingid;
+  ELSE
+    INSERT INTO CWContactGroupSettings (ClientID, GroupID, CCCompliance, CCDelinquency, CCArchitectural, CCDocuments, CCInvoices, CCMaintenance, CCNotifications, CCServiceRequest, CCProfile, CCWebLinks, ViewAllInvoices, ViewInvoiceStatus, CurrentPastDays, PaidPastDays, RejectedPastDays, ProvideCheckImage, ProvideStubImage)
+    VALUES (p_clientid, p_groupid, p_cccompliance, p_ccdelinquency, p_ccarchitectural, p_ccdocuments, p_ccinvoices, p_ccmaintenance, p_ccnotifications, p_ccservicerequest, p_ccprofile, p_ccweblinks, p_viewallinvoices, p_viewinvoicestatus, p_currentpastdays, p_paidpastdays, p_rejectedpastdays, p_providecheckimage, p_providestubimage) RETURNING SettingID INTO NewID;
+  END IF;
+END $$;
+
+-- DirectoryListingOption: "savedirectorylistingoptions" (@NewID out) adds or changes a row of DirectoryListingOptions.
+CREATE OR REPLACE FUNCTION savedirectorylistingoptions(p_clientid integer, p_listingobjecttype integer, p_clientcontactgroupid integer, p_optionid integer, p_show boolean, p_name boolean, p_namefirstlast boolean, p_primaryowner boolean, p_allotherowners boolean, p_primaryoccupant boolean, p_allotheroccupants boolean, p_familymembers boolean, p_thirdparties boolean, p_splitspouse boolean, p_unitaddress boolean, p_unitaddress1 boolean, p_unitaddress2 boolean, p_unitunitnumber boolean, p_unitlotnumber boolean, p_unitcity boolean, p_unitstate boolean, p_unitzipcode boolean, p_unitcountry boolean, p_unitaddressoneline boolean, p_mailingaddress boolean, p_mailingaddress1 boolean, p_mailingaddress2 boolean, p_mailingunitnumber boolean, p_mailinglotnumber boolean, p_mailingcity boolean, p_mailingstate boolean, p_mailingzipcode boolean, p_mailingcountry boolean, p_mailingaddressoneline boolean, p_phone boolean, p_email boolean, p_photo boolean, p_title boolean, p_startdate boolean, p_enddate boolean, p_daterange boolean, p_columnorder text, p_orderby text, p_ownerscanview boolean, p_userid integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE DirectoryListingOptions SET ClientID = p_clientid, ListingObjectType = p_listingobjecttype, ClientContactGroupID = p_clientcontactgroupid, Show = p_show, Name = p_name, NameFirstLast = p_namefirstlast, PrimaryOwner = p_primaryowner, AllOtherOwners = p_allotherowners, PrimaryOccupant = p_primaryoccupant, AllOtherOccupants = p_allotheroccupants, FamilyMembers = p_familymembers, ThirdParties = p_thirdparties, SplitSpouse = p_splitspouse, UnitAddress = p_unitaddress, UnitAddress1 = p_unitaddress1, UnitAddress2 = p_unitaddress2, UnitUnitNumber = p_unitunitnumber, UnitLotNumber = p_unitlotnumber, UnitCity = p_unitcity, UnitState = p_unitstate, UnitZipCode = p_unitzipcode, UnitCountry = p_unitcountry, UnitAddressOneLine = p_unitaddressoneline, MailingAddress = p_mailingaddress, MailingAddress1 = p_mailingaddress1, MailingAddress2 = p_mailingaddress2, MailingUnitNumber = p_mailingunitnumber, MailingLotNumber = p_mailinglotnumber, MailingCity = p_mailingcity, MailingState = p_mailingstate, MailingZipCode = p_mailingzipcode, MailingCountry = p_mailingcountry, MailingAddressOneLine = p_mailingaddressoneline, Phone = p_phone, Email = p_email, Photo = p_photo, Title = p_title, StartDate = p_startdate, EndDate = p_enddate, DateRange = p_daterange, ColumnOrder = p_columnorder, OrderBy = p_orderby, OwnersCanView = p_ownerscanview WHERE OptionID = p_optionid AND coalesce(p_optionid, 0) > 0;
+  IF NOT FOUND THEN
+    INSERT INTO DirectoryListingOptions (ClientID, ListingObjectType, ClientContactGroupID, Show, Name, NameFirstLast, PrimaryOwner, AllOtherOwners, PrimaryOccupant, AllOtherOccupants, FamilyMembers, ThirdParties, SplitSpouse, UnitAddress, UnitAddress1, UnitAddress2, UnitUnitNumber, UnitLotNumber, UnitCity, UnitState, UnitZipCode, UnitCountry, UnitAddressOneLine, MailingAddress, MailingAddress1, MailingAddress2, MailingUnitNumber, MailingLotNumber, MailingCity, MailingState, MailingZipCode, MailingCountry, MailingAddressOneLine, Phone, Email, Photo, Title, StartDate, EndDate, DateRange, ColumnOrder, OrderBy, OwnersCanView)
+    VALUES (p_clientid, p_listingobjecttype, p_clientcontactgroupid, p_show, p_name, p_namefirstlast, p_primaryowner, p_allotherowners, p_primaryoccupant, p_allotheroccupants, p_familymembers, p_thirdparties, p_splitspouse, p_unitaddress, p_unitaddress1, p_unitaddress2, p_unitunitnumber, p_unitlotnumber, p_unitcity, p_unitstate, p_unitzipcode, p_unitcountry, p_unitaddressoneline, p_mailingaddress, p_mailingaddress1, p_mailingaddress2, p_mailingunitnumber, p_mailinglotnumber, p_mailingcity, p_mailingstate, p_mailingzipcode, p_mailingcountry, p_mailingaddressoneline, p_phone, p_email, p_photo, p_title, p_startdate, p_enddate, p_daterange, p_columnorder, p_orderby, p_ownerscanview);
+  END IF;
+END $$;
+
+-- MgmtCo: "savemgmtcosettings" adds or changes a row of MgmtCoSettings.
+CREATE OR REPLACE FUNCTION savemgmtcosettings(p_mgmtcoid integer, p_customerid integer, p_name varchar, p_address1 varchar, p_address2 varchar, p_city varchar, p_state varchar, p_zipcode varchar, p_country varchar, p_phone varchar, p_fax varchar, p_statementfrequency integer, p_statementday integer, p_statementlateday integer, p_statementlatefee numeric, p_statementlatefeepercentage numeric, p_statementlatefeetype integer, p_statementzerobalance boolean, p_statementach boolean, p_statementdelinquent boolean, p_statementcombinetaccts boolean, p_statementgroupsubtotal boolean, p_statementnote text, p_achstatementnote text, p_accountnumbersetting integer, p_accountnumberusedelimiter boolean, p_accountnumberusesuffix boolean, p_accountnumberminlength integer, p_periodclosingtype integer, p_maintenancecompany boolean, p_defaultsalestaxonlabor boolean, p_salestaxcode varchar, p_usepaylease boolean, p_payleasemgmtcoid varchar, p_enablecentraldisbursing boolean, p_postinglimitdays integer, p_usecaliberweb2 boolean, p_useresaledocs boolean, p_apglsettingid varchar, p_enablethirdpartyvendorpayments boolean, p_enabledelinquencyinterest boolean, p_trackvendorinsurance boolean, p_noinsuranceisexpired boolean, p_usewordprintdialog boolean, p_apappendlongdesc boolean, p_doublenames boolean, p_userental boolean, p_useofficialaddress boolean, p_abbreviatestub boolean, p_assignusersbasedoncostcenters boolean, p_useicolligointegration boolean, p_icolligoalwaysgeneratenewmatters boolean, p_nsffee numeric, p_autofines boolean, p_logolastchangedate timestamp, p_promptforvendorrating boolean, p_website text, p_beneficialowner varchar, p_enablesendletteronclose boolean, p_sendstatementsallprimary boolean, p_includeqrcodestatements boolean, p_allowveltalixpayautomation boolean, p_allowavidpayautomation boolean, p_apautomation_enableposttogl boolean, p_apautomation_posttogldate integer, p_apautomation_enableapapproval boolean, p_apautomation_apapprovaldate integer, p_apautomation_enablemanagerapproval boolean, p_apautomation_managerapprovaldate integer) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_mgmtcoid, 0) > 0 THEN
+    UPDATE MgmtCoSettings SET CustomerID = p_customerid, Name = p_name, Address1 = p_address1, Address2 = p_address2, City = p_city, State = p_state, ZipCode = p_zipcode, Country = p_country, Phone = p_phone, Fax = p_fax, StatementFrequency = p_statementfrequency, StatementDay = p_statementday, StatementLateDay = p_statementlateday, StatementLateFee = p_statementlatefee, StatementLateFeePercentage = p_statementlatefeepercentage, StatementLateFeeType = p_statementlatefeetype, StatementZeroBalance = p_statementzerobalance, StatementACH = p_statementach, StatementDelinquent = p_statementdelinquent, StatementCombineTAccts = p_statementcombinetaccts, StatementGroupSubTotal = p_statementgroupsubtotal, StatementNote = p_statementnote, ACHStatementNote = p_achstatementnote, AccountNumberSetting = p_accountnumbersetting, AccountNumberUseDelimiter = p_accountnumberusedelimiter, AccountNumberUseSuffix = p_accountnumberusesuffix, AccountNumberMinLength = p_accountnumberminlength, PeriodClosingType = p_periodclosingtype, MaintenanceCompany = p_maintenancecompany, DefaultSalesTaxOnLabor = p_defaultsalestaxonlabor, SalesTaxCode = p_salestaxcode, UsePaylease = p_usepaylease, PayleaseMgmtCoID = p_payleasemgmtcoid, EnableCentralDisbursing = p_enablecentraldisbursing, PostingLimitDays = p_postinglimitdays, UseCaliberWeb2 = p_usecaliberweb2, UseResaleDocs = p_useresaledocs, APGLSettingID = p_apglsettingid, EnableThirdPartyVendorPayments = p_enablethirdpartyvendorpayments, EnableDelinquencyInterest = p_enabledelinquencyinterest, TrackVendorInsurance = p_trackvendorinsurance, NoInsuranceIsExpired = p_noinsuranceisexpired, UseWordPrintDialog = p_usewordprintdialog, APAppendLongDesc = p_apappendlongdesc, DoubleNames = p_doublenames, UseRental = p_userental, UseOfficialAddress = p_useofficialaddress, AbbreviateStub = p_abbreviatestub, AssignUsersBasedOnCostCenters = p_assignusersbasedoncostcenters, UseiColligoIntegration = p_useicolligointegration, iColligoAlwaysGenerateNewMatters = p_icolligoalwaysgeneratenewmatters, NSFFee = p_nsffee, AutoFines = p_autofines, LogoLastChangeDate = p_logolastchangedate, PromptForVendorRating = p_promptforvendorrating, Website = p_website, BeneficialOwner = p_beneficialowner, EnableSendLetterOnClose = p_enablesendletteronclose, SendStatementsAllPrimary = p_sendstatementsallprimary, IncludeQRCodeStatements = p_includeqrcodestatements, AllowVeltalixPayAutomation = p_allowveltalixpayautomation, AllowAvidPayAutomation = p_allowavidpayautomation, APAutomation_EnablePostToGL = p_apautomation_enableposttogl, APAutomation_PostToGLDate = p_apautomation_posttogldate, APAutomation_EnableAPApproval = p_apautomation_enableapapproval, APAutomation_APApprovalDate = p_apautomation_apapprovaldate, APAutomation_EnableManagerApproval = p_apautomation_enablemanagerapproval, APAutomation_ManagerApprovalDate = p_apautomation_managerapprovaldate WHERE MgmtCoID = p_mgmtcoid;
+  ELSE
+    INSERT INTO MgmtCoSettings (CustomerID, Name, Address1, Address2, City, State, ZipCode, Country, Phone, Fax, StatementFrequency, StatementDay, StatementLateDay, StatementLateFee, StatementLateFeePercentage, StatementLateFeeType, StatementZeroBalance, StatementACH, StatementDelinquent, StatementCombineTAccts, StatementGroupSubTotal, StatementNote, ACHStatementNote, AccountNumberSetting, AccountNumberUseDelimiter, AccountNumberUseSuffix, AccountNumberMinLength, PeriodClosingType, MaintenanceCompany, DefaultSalesTaxOnLabor, SalesTaxCode, UsePaylease, PayleaseMgmtCoID, EnableCentralDisbursing, PostingLimitDays, UseCaliberWeb2, UseResaleDocs, APGLSettingID, EnableThirdPartyVendorPayments, EnableDelinquencyInterest, TrackVendorInsurance, NoInsuranceIsExpired, UseWordPrintDialog, APAppendLongDesc, DoubleNames, UseRental, UseOfficialAddress, AbbreviateStub, AssignUsersBasedOnCostCenters, UseiColligoIntegration, iColligoAlwaysGenerateNewMatters, NSFFee, AutoFines, LogoLastChangeDate, PromptForVendorRating, Website, BeneficialOwner, EnableSendLetterOnClose, SendStatementsAllPrimary, IncludeQRCodeStatements, AllowVeltalixPayAutomation, AllowAvidPayAutomation, APAutomation_EnablePostToGL, APAutomation_PostToGLDate, APAutomation_EnableAPApproval, APAutomation_APApprovalDate, APAutomation_EnableManagerApproval, APAutomation_ManagerApprovalDate)
+    VALUES (p_customerid, p_name, p_address1, p_address2, p_city, p_state, p_zipcode, p_country, p_phone, p_fax, p_statementfrequency, p_statementday, p_statementlateday, p_statementlatefee, p_statementlatefeepercentage, p_statementlatefeetype, p_statementzerobalance, p_statementach, p_statementdelinquent, p_statementcombinetaccts, p_statementgroupsubtotal, p_statementnote, p_achstatementnote, p_accountnumbersetting, p_accountnumberusedelimiter, p_accountnumberusesuffix, p_accountnumberminlength, p_periodclosingtype, p_maintenancecompany, p_defaultsalestaxonlabor, p_salestaxcode, p_usepaylease, p_payleasemgmtcoid, p_enablecentraldisbursing, p_postinglimitdays, p_usecaliberweb2, p_useresaledocs, p_apglsettingid, p_enablethirdpartyvendorpayments, p_enabledelinquencyinterest, p_trackvendorinsurance, p_noinsuranceisexpired, p_usewordprintdialog, p_apappendlongdesc, p_doublenames, p_userental, p_useofficialaddress, p_abbreviatestub, p_assignusersbasedoncostcenters, p_useicolligointegration, p_icolligoalwaysgeneratenewmatters, p_nsffee, p_autofines, p_logolastchangedate, p_promptforvendorrating, p_website, p_beneficialowner, p_enablesendletteronclose, p_sendstatementsallprimary, p_includeqrcodestatements, p_allowveltalixpayautomation, p_allowavidpayautomation, p_apautomation_enableposttogl, p_apautomation_posttogldate, p_apautomation_enableapapproval, p_apautomation_apapprovaldate, p_apautomation_enablemanagerapproval, p_apautomation_managerapprovaldate);
+  END IF;
+END $$;
+
+-- MobileSettings: "savemobilesettings" adds or changes a row of MobileSettings.
+CREATE OR REPLACE FUNCTION savemobilesettings(p_clientid integer, p_allowpics boolean, p_nopicdownload boolean, p_picdownload boolean, p_picdevicetype integer, p_pictype integer, p_picdatelimit boolean, p_nudpic integer, p_picdaterange integer, p_deletepic boolean, p_allowrecs boolean, p_norecdownload boolean, p_recdownload boolean, p_recdevicetype integer, p_rectype integer, p_recdatelimit boolean, p_nudrec integer, p_recdaterange integer, p_deleterec boolean, p_novdownload boolean, p_vdownload boolean, p_vdevicetype integer, p_vdatelimit boolean, p_nudv integer, p_vdaterange integer, p_nomdownload boolean, p_mdownload boolean, p_mdevicetype integer, p_mdatelimit boolean, p_nudm integer, p_mdaterange integer, p_forcelogin boolean, p_allowother boolean, p_employeeid integer) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  INSERT INTO MobileSettings (ClientID, AllowPics, NoPicDownload, PicDownload, PicDeviceType, PicType, PicDateLimit, nudPic, PicDateRange, DeletePic, AllowRecs, NoRecDownload, RecDownload, RecDeviceType, RecType, RecDateLimit, nudRec, RecDateRange, DeleteRec, NoVDownload, VDownload, VDeviceType, VDateLimit, nudV, VDateRange, NoMDownload, MDownload, MDeviceType, MDateLimit, nudM, MDateRange, ForceLogin, AllowOther)
+  VALUES (p_clientid, p_allowpics, p_nopicdownload, p_picdownload, p_picdevicetype, p_pictype, p_picdatelimit, p_nudpic, p_picdaterange, p_deletepic, p_allowrecs, p_norecdownload, p_recdownload, p_recdevicetype, p_rectype, p_recdatelimit, p_nudrec, p_recdaterange, p_deleterec, p_novdownload, p_vdownload, p_vdevicetype, p_vdatelimit, p_nudv, p_vdaterange, p_nomdownload, p_mdownload, p_mdevicetype, p_mdatelimit, p_nudm, p_mdaterange, p_forcelogin, p_allowother);
+END $$;
+
+-- NonStandardACHSetting: "savenonstandardachsetting" adds or changes a row of NonStandardACHSettings.
+CREATE OR REPLACE FUNCTION savenonstandardachsetting(p_id integer, p_bankid integer, p_recordtype integer, p_settingtypeid integer, p_overridevalue varchar, p_isdeleted boolean, p_userid integer) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_id, 0) > 0 THEN
+    UPDATE NonStandardACHSettings SET BankID = p_bankid, RecordType = p_recordtype, SettingTypeID = p_settingtypeid, OverrideValue = p_overridevalue, IsDeleted = p_isdeleted WHERE ID = p_id;
+  ELSE
+    INSERT INTO NonStandardACHSettings (BankID, RecordType, SettingTypeID, OverrideValue, IsDeleted)
+    VALUES (p_bankid, p_recordtype, p_settingtypeid, p_overridevalue, p_isdeleted);
+  END IF;
+END $$;
+
+-- ReportBase: "savereport" (@NewReportID out) adds or changes a row of Reports.
+CREATE OR REPLACE FUNCTION savereport(p_reportdate timestamp, p_reporttype integer, p_refid integer, p_html varchar, p_userid integer, OUT NewReportID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  INSERT INTO Reports (ReportDate, ReportType, RefID, HTML)
+  VALUES (p_reportdate, p_reporttype, p_refid, p_html) RETURNING ReportID INTO NewReportID;
+END $$;
+
+-- Notes: "EXEC LoadNotes <RefType>, <RefID>, <NoteType>" -> the object's notes of the type, newest first.
+CREATE OR REPLACE FUNCTION LoadNotes(p_RefType integer, p_RefID integer, p_NoteType integer) RETURNS SETOF Notes
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Notes n WHERE n.RefType = $1 AND n.RefID = $2 AND (coalesce($3, 0) = 0 OR n.Type = $3) AND NOT n.IsDeleted
+  ORDER BY n.NoteDate DESC, n.NoteID DESC
+$$;
+
+-- "EXEC UpdateNoteText <NoteID>, @Note" changes a note's text.
+CREATE OR REPLACE FUNCTION UpdateNoteText(p_NoteID integer, p_Note text) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Notes SET Note = $2 WHERE NoteID = $1
+$$;
+
+-- The notification setups: "EXEC LoadNotificationProcesses <ProcessType>" -> the processes of the type
+-- (with a ProcessOrder for their order).
+DROP VIEW IF EXISTS NotificationProcessDetail CASCADE;
+CREATE VIEW NotificationProcessDetail AS SELECT p.*, p.ProcessID AS ProcessOrder FROM NotificationProcesses p;
+CREATE OR REPLACE FUNCTION LoadNotificationProcesses(p_ProcessType integer) RETURNS SETOF NotificationProcessDetail
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM NotificationProcessDetail p WHERE p.ProcessType = $1 AND NOT p.IsDeleted ORDER BY p.ProcessName
+$$;
+
+-- The architectural report options: "EXEC LoadAllArchitecturalStages" -> ProcessID, ProcessName of the
+-- architectural processes (ProcessType 2) and their stages.
+CREATE OR REPLACE FUNCTION LoadAllArchitecturalStages() RETURNS TABLE (ProcessID integer, ProcessName varchar, StageID integer, DisplayOrder integer, TemplateID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT p.ProcessID, p.ProcessName::varchar, s.StageID, s.DisplayOrder, s.TemplateID
+  FROM NotificationProcesses p LEFT JOIN NotificationStages s ON s.ProcessID = p.ProcessID AND NOT s.IsDeleted
+  WHERE p.ProcessType = 2 AND NOT p.IsDeleted ORDER BY p.ProcessName, s.DisplayOrder
+$$;
+
+-- NotificationProcess.LoadStages: "EXEC LoadNotificationStages <ProcessID>" -> the stages with their template names.
+CREATE OR REPLACE FUNCTION LoadNotificationStages(p_ProcessID integer) RETURNS TABLE (StageID integer, ProcessID integer, SendLetter boolean,
+  TemplateID integer, AssessFine boolean, FineAmount text, AutoAssessFine boolean, AutoAssessNum integer, AutoAssessFreq integer,
+  FollowUpDays integer, SendOnClose boolean, DisplayOrder integer, TemplateName varchar, AllowUserOverride boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT s.StageID, s.ProcessID, s.SendLetter, s.TemplateID, s.AssessFine, s.FineAmount::text, s.AutoAssessFine, s.AutoAssessNum, s.AutoAssessFreq,
+         s.FollowUpDays, s.SendOnClose, s.DisplayOrder, (SELECT t.Name::varchar FROM Templates t WHERE t.TemplateID = s.TemplateID), s.AllowUserOverride
+  FROM NotificationStages s WHERE s.ProcessID = $1 AND NOT s.IsDeleted ORDER BY s.DisplayOrder
+$$;
+
+-- ACHPaymentPlan: "EXEC LoadPostingCodesForPaymentPlan <ACHPaymentPlanID>" -> the plan's posting codes.
+CREATE OR REPLACE FUNCTION LoadPostingCodesForPaymentPlan(p_PlanID integer) RETURNS TABLE (PostingCodeID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT l.PostingCodeID FROM PaymentPlanPostingCodes l WHERE l.ACHPaymentPlanID = $1
+$$;
+
+-- ACHPaymentPlan: "EXEC LoadTAcctsForPaymentPlan <ACHPaymentPlanID>" -> the plan's transaction accounts.
+CREATE OR REPLACE FUNCTION LoadTAcctsForPaymentPlan(p_PlanID integer) RETURNS TABLE (TAcctID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT l.TAcctID FROM PaymentPlanTAccts l WHERE l.ACHPaymentPlanID = $1
+$$;
+
+-- ACHPaymentPlan.Save: "EXEC DeletePCtoPPLinks <ACHPaymentPlanID>" before the plan's posting codes are written again.
+CREATE OR REPLACE FUNCTION DeletePCtoPPLinks(p_PlanID integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM PaymentPlanPostingCodes WHERE ACHPaymentPlanID = $1
+$$;
+
+-- ACHPaymentPlan.Save: "EXEC DeleteTAccttoPPLinks <ACHPaymentPlanID>".
+CREATE OR REPLACE FUNCTION DeleteTAccttoPPLinks(p_PlanID integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM PaymentPlanTAccts WHERE ACHPaymentPlanID = $1
+$$;
+
+-- ACHPaymentPlan.Save: "EXEC SavePCtoPPLink <ACHPaymentPlanID>, <PostingCodeID>".
+CREATE OR REPLACE FUNCTION SavePCtoPPLink(p_PlanID integer, p_PostingCodeID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO PaymentPlanPostingCodes (ACHPaymentPlanID, PostingCodeID) VALUES ($1, $2)
+$$;
+
+-- ACHPaymentPlan.Save: "EXEC SaveTAccttoPPLink <ACHPaymentPlanID>, <TAcctID>".
+CREATE OR REPLACE FUNCTION SaveTAccttoPPLink(p_PlanID integer, p_TAcctID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO PaymentPlanTAccts (ACHPaymentPlanID, TAcctID) VALUES ($1, $2)
+$$;
+
+-- ACHPaymentPlan.Delete: "EXEC DeleteACHPaymentPlan <ACHPaymentPlanID>, <UserID>".
+CREATE OR REPLACE FUNCTION DeleteACHPaymentPlan(p_PlanID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE ACHPaymentPlans SET IsDeleted = true WHERE ACHPaymentPlanID = $1
+$$;
+
+-- MaintenanceProblem.LoadActions: "EXEC LoadProblemActions <ProblemID>".
+CREATE OR REPLACE FUNCTION LoadProblemActions(p_ProblemID integer) RETURNS SETOF ProblemActions
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ProblemActions a WHERE a.ProblemID = $1 AND NOT a.IsDeleted ORDER BY a.ActionDate, a.PActionID
+$$;
+
+-- MaintenanceProblem.LoadPictures: "EXEC LoadProblemPictures <ProblemID>" -> the pictures (PicRecType 0) of
+-- the problem (RefType AdHocProblem = 44).
+CREATE OR REPLACE FUNCTION LoadProblemPictures(p_ProblemID integer) RETURNS SETOF PicRecs
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM PicRecs p WHERE p.RefType = 44 AND p.RefID = $1 AND p.PicRecType = 0 AND NOT p.IsDeleted ORDER BY p.DisplayOrder, p.PicRecID
+$$;
+
+-- Violation.LoadPictures: "EXEC LoadViolationPictures <ViolationID>" (RefType Violation = 5, pictures).
+CREATE OR REPLACE FUNCTION LoadViolationPictures(p_ViolationID integer) RETURNS SETOF PicRecs
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM PicRecs p WHERE p.RefType = 5 AND p.RefID = $1 AND p.PicRecType = 0 AND NOT p.IsDeleted ORDER BY p.DisplayOrder, p.PicRecID
+$$;
+
+-- Violation and MaintenanceProblem: "EXEC LoadViolationVoiceRecordings <ID>" -> the recordings (PicRecType 1) made on it.
+CREATE OR REPLACE FUNCTION LoadViolationVoiceRecordings(p_RefID integer) RETURNS SETOF PicRecs
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM PicRecs p WHERE p.RefID = $1 AND p.RefType IN (5, 44) AND p.PicRecType = 1 AND NOT p.IsDeleted ORDER BY p.DisplayOrder, p.PicRecID
+$$;
+
+-- Violation.LoadActions: "EXEC LoadViolationActions <ViolationID>".
+CREATE OR REPLACE FUNCTION LoadViolationActions(p_ViolationID integer) RETURNS SETOF ViolationActions
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ViolationActions a WHERE a.ViolationID = $1 AND NOT a.IsDeleted ORDER BY a.ActionDate, a.VActionID
+$$;
+
+-- ReportBase, ReportViewer: "EXEC LoadReportByID <ReportID>" -> the stored report (HTML).
+CREATE OR REPLACE FUNCTION LoadReportByID(p_ReportID integer) RETURNS SETOF Reports
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Reports r WHERE r.ReportID = $1
+$$;
+
+-- ucRecipientsTreeView, the user forms: "LoadRoles" -> RoleID, RoleName of the roles in use.
+CREATE OR REPLACE FUNCTION LoadRoles() RETURNS SETOF Roles
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Roles r WHERE NOT r.IsDeleted ORDER BY r.RoleName
+$$;
+
+-- The scheduler forms: "EXEC LoadScheduleItemParams" -> every scheduled task's parameters.
+CREATE OR REPLACE FUNCTION LoadScheduleItemParams() RETURNS SETOF ScheduleItemParams
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ScheduleItemParams p WHERE NOT p.IsDeleted ORDER BY p.ParentID, p.ID
+$$;
+
+-- The scheduler: "LoadScheduleTaskItemParams" (@ItemID) -> the parameters of one scheduled task.
+CREATE OR REPLACE FUNCTION LoadScheduleTaskItemParams(p_ItemID integer) RETURNS SETOF ScheduleItemParams
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ScheduleItemParams p WHERE p.ParentID = $1 AND NOT p.IsDeleted ORDER BY p.ID
+$$;
+
+-- The scheduler: "LoadScheduleItems" -> the scheduled tasks.
+CREATE OR REPLACE FUNCTION LoadScheduleItems() RETURNS SETOF ScheduleItems
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ScheduleItems s WHERE NOT s.IsDeleted ORDER BY s.ItemName
+$$;
+
+-- ScheduleItem.Delete: "EXEC DeleteScheduleItem <ItemID>" removes the task and its parameters.
+CREATE OR REPLACE FUNCTION DeleteScheduleItem(p_ItemID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE ScheduleItemParams SET IsDeleted = true WHERE ParentID = $1;
+  UPDATE ScheduleItems SET IsDeleted = true WHERE ItemID = $1;
+$$;
+
+-- Settings readers: "LoadSettings" (@SettingName) -> SettingValue rows of the name.
+CREATE OR REPLACE FUNCTION LoadSettings(p_SettingName varchar) RETURNS SETOF Settings
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Settings s WHERE s.SettingName = $1 ORDER BY s.SettingID
+$$;
+
+-- The settings writers: "SaveSetting" (@SettingName, @SettingValue) adds or replaces the value.
+CREATE OR REPLACE FUNCTION SaveSetting(p_SettingName varchar, p_SettingValue text) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Settings s SET SettingValue = $2 WHERE s.SettingName = $1;
+  INSERT INTO Settings (SettingName, SettingValue) SELECT $1, $2 WHERE NOT EXISTS (SELECT 1 FROM Settings s WHERE s.SettingName = $1);
+$$;
+
+-- Template.LoadAssignments: "EXEC LoadTemplateAssignments <TemplateID>" -> ItemType, ItemID, AssignState.
+CREATE OR REPLACE FUNCTION LoadTemplateAssignments(p_TemplateID integer) RETURNS SETOF TemplateAssignments
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM TemplateAssignments t WHERE t.TemplateID = $1 ORDER BY t.ItemType, t.ItemID
+$$;
+
+-- Template.Save: "EXEC ClearTemplateAssignments <TemplateID>" before they are written again.
+CREATE OR REPLACE FUNCTION ClearTemplateAssignments(p_TemplateID integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM TemplateAssignments WHERE TemplateID = $1
+$$;
+
+-- Template.Save: "EXEC SaveTemplateAssignment <TemplateID>, <ItemType>, <ItemID>, <AssignState>".
+CREATE OR REPLACE FUNCTION SaveTemplateAssignment(p_TemplateID integer, p_ItemType integer, p_ItemID integer, p_AssignState integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO TemplateAssignments (TemplateID, ItemType, ItemID, AssignState) VALUES ($1, $2, $3, $4)
+$$;
+
+-- Template: "EXEC LoadTemplateFieldCodes <TemplateID>".
+CREATE OR REPLACE FUNCTION LoadTemplateFieldCodes(p_TemplateID integer) RETURNS SETOF TemplateFieldCodes
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM TemplateFieldCodes t WHERE t.TemplateID = $1 AND NOT t.IsDeleted ORDER BY t.ItemOrder, t.ID
+$$;
+
+-- Template.Save: "EXEC DeleteFieldCodesForTemplateID <TemplateID>".
+CREATE OR REPLACE FUNCTION DeleteFieldCodesForTemplateID(p_TemplateID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE TemplateFieldCodes SET IsDeleted = true WHERE TemplateID = $1
+$$;
+
+-- CaliberVersion.LoadChanges: "EXEC LoadVersionChanges <VersionID>".
+CREATE OR REPLACE FUNCTION LoadVersionChanges(p_VersionID integer) RETURNS SETOF VersionChanges
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM VersionChanges v WHERE v.VersionID = $1 AND NOT v.IsDeleted ORDER BY v.ChangeDate, v.ChangeID
+$$;
+
+-- MobileSettings: "EXEC LoadMobileSettings <ClientID>" -> the client's latest mobile settings.
+CREATE OR REPLACE FUNCTION LoadMobileSettings(p_ClientID integer) RETURNS SETOF MobileSettings
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM MobileSettings m WHERE m.ClientID = $1 ORDER BY m.SettingID DESC LIMIT 1
+$$;
+
+-- CaliberWebSettings: "LoadCaliberWebSetting" (@ClientID) -> the client's web settings.
+CREATE OR REPLACE FUNCTION LoadCaliberWebSetting(p_ClientID integer) RETURNS SETOF CaliberWebSettings
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM CaliberWebSettings c WHERE c.ClientID = $1 AND NOT c.IsDeleted ORDER BY c.SettingID DESC LIMIT 1
+$$;
+
+-- ClientClosingSettings (AutoFines, LoadFunctionsData): "LoadClientClosings" -> each client's closing dates
+-- (the last AR, AP and GL closings) and the settings the closings check.
+CREATE OR REPLACE FUNCTION LoadClientClosings() RETURNS TABLE (ClientID integer, ARClosingDate timestamp, APClosingDate timestamp, GLClosingDate timestamp,
+  CostCenters boolean, ForceBudgetedGL integer, AppliedPaymentSortType integer, RunAutoApplicationThroughToday boolean, UsesCostCenters boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID,
+         (SELECT max(cc.ClosingDate) FROM ClientClosings cc WHERE cc.ClientID = c.ClientID AND cc.ClosingType = 0 AND NOT cc.IsDeleted),
+         (SELECT max(cc.ClosingDate) FROM ClientClosings cc WHERE cc.ClientID = c.ClientID AND cc.ClosingType = 1 AND NOT cc.IsDeleted),
+         (SELECT max(cc.ClosingDate) FROM ClientClosings cc WHERE cc.ClientID = c.ClientID AND cc.ClosingType = 2 AND NOT cc.IsDeleted),
+         c.CostCenters, c.ForceBudgetedGL, c.AppliedPaymentSortType, c.RunAutoApplicationThroughToday,
+         EXISTS (SELECT 1 FROM CostCenters x WHERE x.ClientID = c.ClientID AND NOT x.IsDeleted)
+  FROM Clients c WHERE NOT c.IsDeleted ORDER BY c.ClientID
+$$;
+
+-- Client.LoadPaymentWorkflowDefinition: "EXEC LoadPaymentWorkflowDefinition <ClientID>, <InvoiceID>" -> the
+-- client's invoice workflow.
+CREATE OR REPLACE FUNCTION LoadPaymentWorkflowDefinition(p_ClientID integer, p_InvoiceID integer) RETURNS SETOF PaymentWorkflowDefinitions
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM PaymentWorkflowDefinitions w WHERE w.ClientID = $1 ORDER BY w.WorkflowID DESC LIMIT 1
+$$;
+
+-- PaymentWorkflowDefinition.Save: "SavePaymentWorkflowDefinition" (@NewID out) adds or changes a client's invoice workflow.
+CREATE OR REPLACE FUNCTION SavePaymentWorkflowDefinition(p_WorkflowID integer, p_ClientID integer, p_Received boolean, p_Validated boolean, p_OnHold boolean, p_PostedToGL boolean, p_AutoPostToGL boolean, p_APApproved boolean, p_MgrApproved boolean, p_BoardApproved boolean, p_AllowBoardApprovedOverride boolean, p_ReadyToPay boolean, p_Rejected boolean, p_ValidatedComp boolean, p_PostedToGLComp boolean, p_APApprovedComp boolean, p_MgrApprovedComp boolean, p_BoardApprovedComp boolean, p_ReadyToPayComp boolean, p_APApprovedNum integer, p_MgrApprovedNum integer, p_BoardApprovedNum integer, p_AutoCheck boolean, p_RefundsToReadyToPay boolean, p_APAutomationEnableOverrideMS boolean, p_APAutomationEnablePostToGL boolean, p_APAutomationPostToGLDate integer, p_APAutomationEnableAPApproval boolean, p_APAutomationAPApprovalDate integer, p_APAutomationEnableManagerApproval boolean, p_APAutomationManagerApprovalDate integer, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_WorkflowID, 0) > 0 THEN
+    UPDATE PaymentWorkflowDefinitions SET ClientID = p_ClientID, Received = p_Received, Validated = p_Validated, OnHold = p_OnHold, PostedToGL = p_PostedToGL, AutoPostToGL = p_AutoPostToGL, APApproved = p_APApproved, MgrApproved = p_MgrApproved, BoardApproved = p_BoardApproved, AllowBoardApprovedOverride = p_AllowBoardApprovedOverride, ReadyToPay = p_ReadyToPay, Rejected = p_Rejected, ValidatedComp = p_ValidatedComp, PostedToGLComp = p_PostedToGLComp, APApprovedComp = p_APApprovedComp, MgrApprovedComp = p_MgrApprovedComp, BoardApprovedComp = p_BoardApprovedComp, ReadyToPayComp = p_ReadyToPayComp, APApprovedNum = p_APApprovedNum, MgrApprovedNum = p_MgrApprovedNum, BoardApprovedNum = p_BoardApprovedNum, AutoCheck = p_AutoCheck, RefundsToReadyToPay = p_RefundsToReadyToPay, APAutomationEnableOverrideMS = p_APAutomationEnableOverrideMS, APAutomationEnablePostToGL = p_APAutomationEnablePostToGL, APAutomationPostToGLDate = p_APAutomationPostToGLDate, APAutomationEnableAPApproval = p_APAutomationEnableAPApproval, APAutomationAPApprovalDate = p_APAutomationAPApprovalDate, APAutomationEnableManagerApproval = p_APAutomationEnableManagerApproval, APAutomationManagerApprovalDate = p_APAutomationManagerApprovalDate WHERE WorkflowID = p_WorkflowID;
+    NewID := p_WorkflowID;
+  ELSE
+    INSERT INTO PaymentWorkflowDefinitions (ClientID, Received, Validated, OnHold, PostedToGL, AutoPostToGL, APApproved, MgrApproved, BoardApproved, AllowBoardApprovedOverride, ReadyToPay, Rejected, ValidatedComp, PostedToGLComp, APApprovedComp, MgrApprovedComp, BoardApprovedComp, ReadyToPayComp, APApprovedNum, MgrApprovedNum, BoardApprovedNum, AutoCheck, RefundsToReadyToPay, APAutomationEnableOverrideMS, APAutomationEnablePostToGL, APAutomationPostToGLDate, APAutomationEnableAPApproval, APAutomationAPApprovalDate, APAutomationEnableManagerApproval, APAutomationManagerApprovalDate)
+    VALUES (p_ClientID, p_Received, p_Validated, p_OnHold, p_PostedToGL, p_AutoPostToGL, p_APApproved, p_MgrApproved, p_BoardApproved, p_AllowBoardApprovedOverride, p_ReadyToPay, p_Rejected, p_ValidatedComp, p_PostedToGLComp, p_APApprovedComp, p_MgrApprovedComp, p_BoardApprovedComp, p_ReadyToPayComp, p_APApprovedNum, p_MgrApprovedNum, p_BoardApprovedNum, p_AutoCheck, p_RefundsToReadyToPay, p_APAutomationEnableOverrideMS, p_APAutomationEnablePostToGL, p_APAutomationPostToGLDate, p_APAutomationEnableAPApproval, p_APAutomationAPApprovalDate, p_APAutomationEnableManagerApproval, p_APAutomationManagerApprovalDate) RETURNING WorkflowID INTO NewID;
+  END IF;
+END $$;
+
+-- ===== Deletes and clears =====
+
+-- The objects' Delete: "EXEC DeleteObject <ObjectType>, <ID>, <UserID>" flags the object's row deleted
+-- (or removes it where its table keeps no IsDeleted flag); ObjectType is the program's ObjectTypes value.
+CREATE OR REPLACE FUNCTION DeleteObject(p_ObjectType integer, p_ID integer, p_UserID integer) RETURNS void
+LANGUAGE plpgsql AS $$
+DECLARE t text; k text;
+BEGIN
+  SELECT m.t, m.k INTO t, k FROM (VALUES
+    (1, 'clients', 'clientid'), (2, 'groups', 'groupid'), (3, 'units', 'unitid'), (4, 'commonareas', 'commonareaid'),
+    (5, 'violations', 'violationid'), (10, 'employees', 'employeeid'), (11, 'roles', 'roleid'), (13, 'unitaccounts', 'unitaccountid'),
+    (14, 'vendors', 'vendorid'), (16, 'vendornotes', 'vendornoteid'), (22, 'notes', 'noteid'), (23, 'notecategories', 'categoryid'),
+    (24, 'contacts', 'contactid'), (25, 'clientcontacts', 'clientcontactid'), (26, 'familymembers', 'familymemberid'),
+    (27, 'picrecs', 'picrecid'), (28, 'employees', 'employeeid'), (29, 'billingrecords', 'billingrecordid'), (31, 'templates', 'templateid'),
+    (32, 'kbcategories', 'kbcatid'), (33, 'kbitems', 'kbitemid'), (34, 'notificationprocesses', 'processid'),
+    (35, 'notificationstages', 'stageid'), (36, 'kbitemoverrides', 'id'), (37, 'kbitemprocessoverrides', 'id'), (38, 'ccrs', 'ccrid'),
+    (39, 'violationactions', 'vactionid'), (40, 'hearings', 'hearingid'), (41, 'fines', 'fineid'), (42, 'printeddocuments', 'pdocid'),
+    (43, 'problemactions', 'pactionid'), (44, 'maintenanceproblems', 'problemid'), (52, 'insurance', 'insuranceid'),
+    (54, 'passbadgekeys', 'pbkid'), (55, 'vehicles', 'vehicleid'), (56, 'pets', 'petid'), (57, 'contactalternateaddresses', 'addressid'),
+    (58, 'materials', 'materialid'), (59, 'timematerialentries', 'tmid'), (60, 'emergencycontacts', 'ecid'), (61, 'inspections', 'inspectionid'),
+    (62, 'maintenancecategories', 'categoryid'), (67, 'versions', 'versionid'), (68, 'versionchanges', 'changeid'),
+    (69, 'delinquencystages', 'stageid'), (70, 'deposits', 'depositid'), (71, 'deposititems', 'deposititemid'), (72, 'insurance', 'insuranceid'),
+    (74, 'depositslipsettings', 'id'), (75, 'multiunitowners', 'muoid'), (76, 'fieldcodes', 'fieldcodeid'), (79, 'phones', 'phoneid'),
+    (80, 'emails', 'emailid'), (83, 'gldeposits', 'gldepositid'), (84, 'scheduleitems', 'itemid'), (90, 'applicants', 'applicantid'),
+    (92, 'contactgroups', 'groupid'), (97, 'documents', 'documentid')) AS m(o, t, k)
+  WHERE m.o = p_ObjectType;
+  IF t IS NULL OR to_regclass(t) IS NULL THEN RETURN; END IF;
+  IF EXISTS (SELECT 1 FROM information_schema.columns c WHERE c.table_schema = current_schema() AND c.table_name = t AND c.column_name = 'isdeleted') THEN
+    EXECUTE format('UPDATE %I SET IsDeleted = true WHERE %I = $1', t, k) USING p_ID;
+  ELSE
+    EXECUTE format('DELETE FROM %I WHERE %I = $1', t, k) USING p_ID;
+  END IF;
+END $$;
+
+-- Bank.Delete: "EXEC DeleteBank <BankID>, <UserID>".
+CREATE OR REPLACE FUNCTION DeleteBank(p_BankID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Banks SET IsDeleted = true WHERE BankID = $1
+$$;
+
+-- DocumentXXX.Delete: "EXEC DeleteDocument <DocumentID>, <UserID>".
+CREATE OR REPLACE FUNCTION DeleteDocument(p_DocumentID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Documents SET IsDeleted = true WHERE DocumentID = $1
+$$;
+
+-- Unit.SavePlatMap: "EXEC SavePolyData <MappingType>, <GroupID>, <UnitID>, <PolyID>, '<PolyData>', <UserID>" ->
+-- the shape's key (scalar): the home's plat map shape.
+CREATE OR REPLACE FUNCTION SavePolyData(p_MappingType integer, p_GroupID integer, p_UnitID integer, p_PolyID integer, p_PolyData text, p_UserID integer)
+RETURNS TABLE (PolyID integer)
+LANGUAGE plpgsql AS $$
+DECLARE v integer := coalesce(nullif(p_PolyID, 0), (SELECT coalesce(max(u.PolyID), 0) + 1 FROM Units u));
+BEGIN
+  UPDATE Units SET PolyID = v, PolyData = p_PolyData WHERE UnitID = p_UnitID;
+  RETURN QUERY SELECT v;
+END $$;
+
+-- Unit.DeletePlatMap, Group: "EXEC DeletePolyData <PolyID>" removes the shape.
+CREATE OR REPLACE FUNCTION DeletePolyData(p_PolyID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Units SET PolyID = NULL, PolyData = NULL WHERE PolyID = $1
+$$;
+
+-- ViolationMonitoredReason.Delete: "DeleteViolationMonitoredReason" (@ViolationMonitoredReasonID, @UserID).
+CREATE OR REPLACE FUNCTION DeleteViolationMonitoredReason(p_ReasonID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE ViolationMonitoredReasons SET IsDeleted = true WHERE ReasonID = $1
+$$;
+
+-- CFType: "ClearClientCFLink" (@ClientID, @CFTypeID, @UserID) unlinks the custom field type from the client.
+CREATE OR REPLACE FUNCTION ClearClientCFLink(p_ClientID integer, p_CFTypeID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM ClientCFLinks WHERE ClientID = $1 AND CFTypeID = $2
+$$;
+
+-- CaliberWebSettings: "SavePaymentProviderLink" (@ClientID, @PPID, @UserID) links a payment provider to the client.
+CREATE OR REPLACE FUNCTION SavePaymentProviderLink(p_ClientID integer, p_PPID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO LinkClientToPaymentProvider (ClientID, PPID) SELECT $1, $2
+  WHERE NOT EXISTS (SELECT 1 FROM LinkClientToPaymentProvider l WHERE l.ClientID = $1 AND l.PPID = $2)
+$$;
+
+-- CaliberWebSettings: "ClearPaymentProviderLink" (@ClientID, @PPID, @UserID) unlinks it.
+CREATE OR REPLACE FUNCTION ClearPaymentProviderLink(p_ClientID integer, p_PPID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM LinkClientToPaymentProvider WHERE ClientID = $1 AND PPID = $2
+$$;
+
+-- UnitAccount.Save (a new account): "EXEC UpdateNextDuesAmounts <UnitAccountID>, <ClientID>, '<start>', '<end>'" ->
+-- the account's NextDuesAmount: its charges posted in the window (next month).
+CREATE OR REPLACE FUNCTION UpdateNextDuesAmounts(p_UnitAccountID integer, p_ClientID integer, p_Start timestamp, p_End timestamp) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE UnitAccounts ua SET NextDuesAmount = coalesce((SELECT sum(a.Amount) FROM ARTransactions a JOIN PostingCodes pc ON pc.PostingCodeID = a.PostingCodeID AND pc.Type = 0
+                                                       WHERE a.UnitAccountID = ua.UnitAccountID AND a.PostingDate BETWEEN $3 AND $4 AND NOT a.IsDeleted AND NOT a.Reversed), 0)
+  WHERE ua.UnitAccountID = $1 AND ua.ClientID = $2
+$$;
+
+-- CommonFunctions.GetNextDuesAmount: "EXEC GetNextDuesAmountForUnitAccount <UnitAccountID>" (scalar).
+CREATE OR REPLACE FUNCTION GetNextDuesAmountForUnitAccount(p_UnitAccountID integer) RETURNS TABLE (NextDuesAmount numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(ua.NextDuesAmount, 0) FROM UnitAccounts ua WHERE ua.UnitAccountID = $1
+$$;
+
+-- ===== Lookups =====
+
+-- ARTransaction.ReverseEntry: "EXEC GetAppliedInterestTransactions <ARTransactionID>" -> the interest applied
+-- to the charge (AppliedInterestID, InterestARTransactionID, AppliedInterestARTransactionID, the interest entry).
+CREATE OR REPLACE FUNCTION GetAppliedInterestTransactions(p_ARTransactionID integer) RETURNS TABLE (AppliedInterestID integer,
+  InterestARTransactionID integer, AppliedInterestARTransactionID integer, AppliedInterestAmount numeric, ARTransactionID integer,
+  PostingDate timestamp, PostingCodeID integer, Amount numeric, Description varchar, UnitAccountID integer, TAcctID integer, ClientID integer,
+  GLTransactionID integer, PaymentType integer, RefNumber varchar, Source integer, BatchID integer, SplitLinkID integer, Reversed boolean,
+  ReversalID integer, ChangedID integer, Refund boolean, RefundInvoiceID integer, ARBasis integer, ACH boolean, ACHDefID integer,
+  DelinquencyID integer, CCID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT ai.ID, ai.InterestARTransactionID, ai.ARTransactionID, ai.Amount, a.ARTransactionID, a.PostingDate, a.PostingCodeID,
+         a.Amount, a.Description::varchar, a.UnitAccountID, a.TAcctID, a.ClientID, a.GLTransactionID, a.PaymentType, a.RefNumber::varchar, a.Source,
+         a.BatchID, a.SplitLinkID, a.Reversed, a.ReversalID, a.ChangedID, a.Refund, a.RefundInvoiceID, a.ARBasis, a.ACH, a.ACHDefID,
+         a.DelinquencyID, a.CCID
+  FROM AppliedInterest ai JOIN ARTransactions a ON a.ARTransactionID = ai.InterestARTransactionID
+  WHERE ai.ARTransactionID = $1 AND NOT ai.IsDeleted
+$$;
+
+-- ARTransaction.ReverseEntry: "EXEC GetAppliedInterestTransactionsFromInterestTransactionID <ARTransactionID>"
+-- -> the same, found from the interest entry.
+CREATE OR REPLACE FUNCTION GetAppliedInterestTransactionsFromInterestTransactionID(p_ARTransactionID integer) RETURNS TABLE (AppliedInterestID integer,
+  InterestARTransactionID integer, AppliedInterestARTransactionID integer, AppliedInterestAmount numeric, ARTransactionID integer,
+  PostingDate timestamp, PostingCodeID integer, Amount numeric, Description varchar, UnitAccountID integer, TAcctID integer, ClientID integer,
+  GLTransactionID integer, PaymentType integer, RefNumber varchar, Source integer, BatchID integer, SplitLinkID integer, Reversed boolean,
+  ReversalID integer, ChangedID integer, Refund boolean, RefundInvoiceID integer, ARBasis integer, ACH boolean, ACHDefID integer,
+  DelinquencyID integer, CCID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT ai.ID, ai.InterestARTransactionID, ai.ARTransactionID, ai.Amount, a.ARTransactionID, a.PostingDate, a.PostingCodeID,
+         a.Amount, a.Description::varchar, a.UnitAccountID, a.TAcctID, a.ClientID, a.GLTransactionID, a.PaymentType, a.RefNumber::varchar, a.Source,
+         a.BatchID, a.SplitLinkID, a.Reversed, a.ReversalID, a.ChangedID, a.Refund, a.RefundInvoiceID, a.ARBasis, a.ACH, a.ACHDefID,
+         a.DelinquencyID, a.CCID
+  FROM AppliedInterest ai JOIN ARTransactions a ON a.ARTransactionID = ai.InterestARTransactionID
+  WHERE ai.InterestARTransactionID = $1 AND NOT ai.IsDeleted
+$$;
+
+-- ARTransaction: "EXEC ClearAppliedInterestTransactions <AppliedInterestID>" removes an interest application.
+CREATE OR REPLACE FUNCTION ClearAppliedInterestTransactions(p_AppliedInterestID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE AppliedInterest SET IsDeleted = true WHERE ID = $1
+$$;
+
+-- ARTransaction: "EXEC UpdateAppliedInterestLinks <InterestARTransactionID>, <NewARTransactionID>" moves the
+-- interest's applications to the new entry.
+CREATE OR REPLACE FUNCTION UpdateAppliedInterestLinks(p_InterestARTransactionID integer, p_ARTransactionID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE AppliedInterest SET ARTransactionID = $2 WHERE InterestARTransactionID = $1 AND NOT IsDeleted
+$$;
+
+-- ARTransaction.ReverseEntry: "ClearAppliedInterestByARTransactionID" (@ARInterestTransactionID, @UserID).
+CREATE OR REPLACE FUNCTION ClearAppliedInterestByARTransactionID(p_ARTransactionID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE AppliedInterest SET IsDeleted = true WHERE (ARTransactionID = $1 OR InterestARTransactionID = $1) AND NOT IsDeleted
+$$;
+
+-- ARTransaction.ReverseEntry, Invoice.Void: "ClearAppliedPaymentByARTransactionID" (@ARTransactionID,
+-- @InputPostingDate, @UserID) takes back the payments applied to or from the entry.
+CREATE OR REPLACE FUNCTION ClearAppliedPaymentByARTransactionID(p_ARTransactionID integer, p_PostingDate timestamp, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE AppliedPayments SET IsDeleted = true WHERE (ARTransChargeID = $1 OR ARTransPaymentID = $1) AND NOT IsDeleted
+$$;
+
+-- ARTransaction: "EXEC UpdateAppliedPaymentsLinkage <OldARTransactionID>, <NewARTransactionID>, <UserID>"
+-- moves the payment applications from one entry to another.
+CREATE OR REPLACE FUNCTION UpdateAppliedPaymentsLinkage(p_OldID integer, p_NewID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE AppliedPayments SET ARTransPaymentID = $2 WHERE ARTransPaymentID = $1 AND NOT IsDeleted;
+  UPDATE AppliedPayments SET ARTransChargeID = $2 WHERE ARTransChargeID = $1 AND NOT IsDeleted;
+$$;
+
+-- AppliedPayment.Save: "AR_SavePaymentApplication" (@ID, @ARTransChargeID, @ARTransPaymentID, @Amount,
+-- @GLTransactionID, @PostingDate, @ApplicationType, @UserID; @NewID out) applies a payment to a charge.
+CREATE OR REPLACE FUNCTION AR_SavePaymentApplication(p_ID integer, p_ARTransChargeID integer, p_ARTransPaymentID integer, p_Amount numeric,
+  p_GLTransactionID integer, p_PostingDate timestamp, p_ApplicationType integer, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_ID, 0) > 0 THEN
+    UPDATE AppliedPayments SET ARTransChargeID = p_ARTransChargeID, ARTransPaymentID = p_ARTransPaymentID, Amount = p_Amount,
+           GLTransactionID = p_GLTransactionID, PostingDate = p_PostingDate, ApplicationType = p_ApplicationType WHERE ID = p_ID;
+    NewID := p_ID;
+  ELSE
+    INSERT INTO AppliedPayments (ARTransChargeID, ARTransPaymentID, Amount, GLTransactionID, PostingDate, ApplicationType)
+    VALUES (p_ARTransChargeID, p_ARTransPaymentID, p_Amount, p_GLTransactionID, p_PostingDate, p_ApplicationType) RETURNING ID INTO NewID;
+  END IF;
+END $$;
+
+-- ARTransaction.ReverseEntry: "EXEC ConfirmReversalScenario <ARTransactionID>, <TokenID>" -> true when the
+-- reversal the token stands for has written its entry (one reversing the transaction exists).
+CREATE OR REPLACE FUNCTION ConfirmReversalScenario(p_ARTransactionID integer, p_TokenID integer) RETURNS TABLE (Confirmed boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT EXISTS (SELECT 1 FROM ARTransactions a WHERE a.ReversalID = $1 AND NOT a.IsDeleted) OR
+         coalesce((SELECT r.Reversed FROM ARTransactions r WHERE r.ARTransactionID = $1), false)
+$$;
+
+-- GetArchiveSettings: the archive options (ArchiveOptions.Load).
+CREATE OR REPLACE FUNCTION GetArchiveSettings() RETURNS SETOF ArchiveOptions
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ArchiveOptions ORDER BY ID DESC LIMIT 1
+$$;
+
+-- ArchiveOptions.Save: "EXEC SaveArchiveOptions <SaveLettersOption>, <Archive>, ..." -> the archive options (one row).
+CREATE OR REPLACE FUNCTION SaveArchiveOptions(p_SaveLettersOption integer, p_Archive integer, p_PrintedDocuments integer, p_CheckStubImages integer, p_Documents integer,
+  p_Statements integer, p_Pictures integer, p_Months integer, p_FilePath varchar) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM ArchiveOptions;
+  INSERT INTO ArchiveOptions (SaveLettersOption, Archive, PrintedDocuments, CheckStubImages, Documents, Statements, Pictures, Months, FilePath)
+  VALUES ($1, $2 <> 0, $3 <> 0, $4 <> 0, $5 <> 0, $6 <> 0, $7 <> 0, $8, $9);
+$$;
+
+-- Billing: "EXEC GetBillingExceptionsByClient <ClientID>" -> the late fee and billing exceptions of the
+-- client's accounts (UnitAccountID, the exception and the billing records it covers).
+CREATE OR REPLACE FUNCTION GetBillingExceptionsByClient(p_ClientID integer) RETURNS TABLE (ExceptionID integer, UnitAccountID integer,
+  ExceptionType integer, EndDate timestamp, BillingRecordID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT e.ExceptionID, e.UnitAccountID, e.ExceptionType, e.EndDate, l.BillingRecordID
+  FROM LateFeeExceptions e JOIN UnitAccounts ua ON ua.UnitAccountID = e.UnitAccountID LEFT JOIN ExceptionBRLinks l ON l.ExceptionID = e.ExceptionID
+  WHERE ua.ClientID = $1 AND NOT e.IsDeleted
+$$;
+
+-- frmViewPostableTransactions: "GetBillingRecordsForUnitAccountID" (@UnitAccountID) -> the billing records that
+-- bill the account's client (Name, Description, StartDate, EndDate, Frequency).
+CREATE OR REPLACE FUNCTION GetBillingRecordsForUnitAccountID(p_UnitAccountID integer) RETURNS SETOF BillingRecords
+LANGUAGE sql STABLE AS $$
+  SELECT b.* FROM BillingRecords b JOIN UnitAccounts ua ON ua.ClientID = b.ClientID WHERE ua.UnitAccountID = $1 AND NOT b.IsDeleted ORDER BY b.Name
+$$;
+
+-- frmSelectClientContactEmails: "EXEC GetClientContactGroupsAndEmailAddresses <ClientID>" -> the client's
+-- contact groups (GroupID, GroupName); the callers read the group members' e-mails as a second table.
+CREATE OR REPLACE FUNCTION GetClientContactGroupsAndEmailAddresses(p_ClientID integer) RETURNS TABLE (GroupID integer, GroupName varchar, Email varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT g.GroupID, g.GroupName::varchar, e.Email::varchar
+  FROM ContactGroups g LEFT JOIN LinkContactToContactGroup l ON l.ContactGroupID = g.GroupID
+  LEFT JOIN Emails e ON e.RefType = 25 AND e.RefID = l.ContactID AND NOT e.IsDeleted
+  WHERE g.ClientID = $1 AND NOT g.IsDeleted ORDER BY g.GroupName
+$$;
+
+-- DirectoryListingOption: "EXEC GetClientDirectoryListOptOutOptions <ClientID>, <ListingObjectType>".
+CREATE OR REPLACE FUNCTION GetClientDirectoryListOptOutOptions(p_ClientID integer, p_ListingObjectType integer) RETURNS SETOF DirectoryListingOptions
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM DirectoryListingOptions d WHERE d.ClientID = $1 AND d.ListingObjectType = $2 ORDER BY d.OptionID DESC LIMIT 1
+$$;
+
+-- HeaderLogo, ReportBase: "GetClientHeaderLogo" (@ClientID, @RefType) -> the client's logo for the use.
+CREATE OR REPLACE FUNCTION GetClientHeaderLogo(p_ClientID integer, p_RefType integer) RETURNS SETOF ClientHeaderLogos
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ClientHeaderLogos l WHERE l.ClientID = $1 AND (coalesce($2, 0) = 0 OR l.RefType = $2) AND NOT l.IsDeleted ORDER BY l.LogoID DESC LIMIT 1
+$$;
+
+-- Bank: "EXEC GetClientIDsPerBank <BankID>" -> the clients with an account at the bank.
+CREATE OR REPLACE FUNCTION GetClientIDsPerBank(p_BankID integer) RETURNS TABLE (ClientID integer, ClientName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT DISTINCT c.ClientID, c.ClientName::varchar FROM Accounts a JOIN Clients c ON c.ClientID = a.ClientID
+  WHERE a.BankID = $1 AND NOT a.IsDeleted AND NOT c.IsDeleted ORDER BY 2
+$$;
+
+-- DelinquencyProcess: "GetDelinquencyCountForDelinquencyProcess" (@ProcessID) -> the delinquencies in the process (scalar).
+CREATE OR REPLACE FUNCTION GetDelinquencyCountForDelinquencyProcess(p_ProcessID integer) RETURNS TABLE (DelinquencyCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT count(*)::integer FROM Delinquencies d WHERE d.ProcessID = $1 AND NOT d.IsDeleted
+$$;
+
+-- DelinquencyStage: "GetDelinquencyCountForDelinquencyStage" (@StageID) -> the delinquencies at the stage (scalar).
+CREATE OR REPLACE FUNCTION GetDelinquencyCountForDelinquencyStage(p_StageID integer) RETURNS TABLE (DelinquencyCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT count(*)::integer FROM Delinquencies d WHERE d.StageID = $1 AND NOT d.IsDeleted
+$$;
+
+-- Group.LoadStats: "EXEC GetGroupStats <GroupID>" -> counts of the group's homes, common areas, violations and problems.
+CREATE OR REPLACE FUNCTION GetGroupStats(p_GroupID integer) RETURNS TABLE (UnitCount integer, CACount integer, OpenViolationCount integer,
+  PastDueCount integer, OpenMaintenanceProblems integer, MonitoredCount integer, Score integer)
+LANGUAGE sql STABLE AS $$
+  SELECT (SELECT count(*)::integer FROM Units u WHERE u.GroupID = $1 AND NOT u.IsDeleted),
+         (SELECT count(*)::integer FROM CommonAreas c WHERE c.GroupID = $1 AND NOT c.IsDeleted),
+         (SELECT count(*)::integer FROM Violations v WHERE v.GroupID = $1 AND v.ClosedDate IS NULL AND NOT v.IsDeleted),
+         (SELECT count(*)::integer FROM Violations v WHERE v.GroupID = $1 AND v.ClosedDate IS NULL AND NOT v.IsDeleted
+            AND EXISTS (SELECT 1 FROM ViolationActions a WHERE a.ViolationID = v.ViolationID AND a.ManualNextActionDate < LOCALTIMESTAMP AND NOT a.IsDeleted)),
+         (SELECT count(*)::integer FROM MaintenanceProblems m WHERE m.GroupID = $1 AND m.Status = 0 AND NOT m.IsDeleted),
+         (SELECT count(*)::integer FROM Violations v WHERE v.GroupID = $1 AND v.ClosedDate IS NULL AND v.Status = 2 AND NOT v.IsDeleted),
+         0
+$$;
+
+-- KBCategory: "GetKBCatSingle" (@KBCatID).
+CREATE OR REPLACE FUNCTION GetKBCatSingle(p_KBCatID integer) RETURNS SETOF KBCategories
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM KBCategories k WHERE k.KBCatID = $1
+$$;
+
+-- KBItem: "GetKBItemSingle" (@KBItemID).
+CREATE OR REPLACE FUNCTION GetKBItemSingle(p_KBItemID integer) RETURNS SETOF KBItems
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM KBItems k WHERE k.KBItemID = $1
+$$;
+
+-- KBCategory.Delete: "GetKBCatUsageCount" (@KBCatID) -> Count of the violations and problems filed under it.
+CREATE OR REPLACE FUNCTION GetKBCatUsageCount(p_KBCatID integer) RETURNS TABLE (Count integer)
+LANGUAGE sql STABLE AS $$
+  SELECT ((SELECT count(*) FROM Violations v WHERE v.KBCatID = $1 AND NOT v.IsDeleted) + (SELECT count(*) FROM MaintenanceProblems m WHERE m.KBCatID = $1 AND NOT m.IsDeleted))::integer
+$$;
+
+-- KBItem.Delete: "GetKBItemUsageCount" (@KBItemID) -> Count of the violations and problems filed under it.
+CREATE OR REPLACE FUNCTION GetKBItemUsageCount(p_KBItemID integer) RETURNS TABLE (Count integer)
+LANGUAGE sql STABLE AS $$
+  SELECT ((SELECT count(*) FROM Violations v WHERE v.KBItemID = $1 AND NOT v.IsDeleted) + (SELECT count(*) FROM MaintenanceProblems m WHERE m.KBItemID = $1 AND NOT m.IsDeleted))::integer
+$$;
+
+-- KBCategory.Save: "SaveKBCategory" (@KBCatID, @KBCatType, @CategoryName, @Inactive, @UserID; @NewID out).
+CREATE OR REPLACE FUNCTION SaveKBCategory(p_KBCatID integer, p_KBCatType integer, p_CategoryName varchar, p_Inactive boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_KBCatID, 0) > 0 THEN
+    UPDATE KBCategories SET CategoryName = p_CategoryName, KBCatType = p_KBCatType, Inactive = p_Inactive WHERE KBCatID = p_KBCatID;
+    NewID := p_KBCatID;
+  ELSE
+    INSERT INTO KBCategories (CategoryName, KBCatType, Inactive, CreatedBy) VALUES (p_CategoryName, p_KBCatType, p_Inactive, p_UserID) RETURNING KBCatID INTO NewID;
+  END IF;
+END $$;
+
+-- The lockbox files: "EXEC GetLockboxCodesForClientIDAndBankID <ClientID>, <BankID>" -> the lockbox codes of the
+-- client's posting codes.
+CREATE OR REPLACE FUNCTION GetLockboxCodesForClientIDAndBankID(p_ClientID integer, p_BankID integer) RETURNS TABLE (LockboxCode varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT DISTINCT pc.LockboxCode::varchar FROM PostingCodes pc WHERE pc.ClientID = $1 AND pc.LockBoxFlag AND coalesce(pc.LockboxCode, '') <> '' AND NOT pc.IsDeleted
+$$;
+
+-- CPGClient: "EXEC CPG_GetLockboxCodesForClientID <ClientID>" -> the client's lockbox codes.
+CREATE OR REPLACE FUNCTION CPG_GetLockboxCodesForClientID(p_ClientID integer) RETURNS TABLE (LockboxCode varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT DISTINCT pc.LockboxCode::varchar FROM PostingCodes pc WHERE pc.ClientID = $1 AND pc.LockBoxFlag AND coalesce(pc.LockboxCode, '') <> '' AND NOT pc.IsDeleted
+$$;
+
+-- SyncItem: "EXEC CPG_LoadClients '<ClientID,ClientID,...>'" -> the listed clients.
+CREATE OR REPLACE FUNCTION CPG_LoadClients(p_ClientIDs text) RETURNS SETOF ClientDetail
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ClientDetail c WHERE c.ClientID::text = ANY (string_to_array(replace(coalesce($1, ''), ' ', ''), ',')) ORDER BY c.ClientName
+$$;
+
+-- Violation: "EXEC GetNextViolationNumberByGroupID <GroupID>" -> the next violation number in the group (scalar).
+CREATE OR REPLACE FUNCTION GetNextViolationNumberByGroupID(p_GroupID integer) RETURNS TABLE (NextNumber integer)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(max(CASE WHEN v.ViolationNumber::text ~ '^[0-9]+$' THEN v.ViolationNumber::text::integer END), 0) + 1 FROM Violations v WHERE v.GroupID = $1
+$$;
+
+-- MaintenanceProblem: "EXEC GetNextWorkOrderNumberByGroupID <GroupID>" -> the next work order number (scalar).
+CREATE OR REPLACE FUNCTION GetNextWorkOrderNumberByGroupID(p_GroupID integer) RETURNS TABLE (NextNumber integer)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(max(CASE WHEN m.WorkOrderNumber::text ~ '^[0-9]+$' THEN m.WorkOrderNumber::text::integer END), 0) + 1 FROM MaintenanceProblems m WHERE m.GroupID = $1
+$$;
+
+-- The e-mail senders: "EXEC GetEmailSMTPHost" -> the company's SMTP host setting (scalar).
+CREATE OR REPLACE FUNCTION GetEmailSMTPHost() RETURNS TABLE (SMTPHost text)
+LANGUAGE sql STABLE AS $$
+  SELECT s.SettingValue FROM Settings s WHERE s.SettingName = 'SMTPHost' ORDER BY s.SettingID LIMIT 1
+$$;
+
+-- AppliedPaymentProcess: "EXEC InsertErrorLog 0, -99, '<message>'" -> a row of ErrorLog.
+-- (Data.LogError and frmInvoiceEntry send the same three: @RefType, @UserID, @Text.)
+CREATE OR REPLACE FUNCTION InsertErrorLog(p_RefType integer, p_RefID integer, p_Text text) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO ErrorLog (RefType, RefID, Text) VALUES ($1, $2, $3)
+$$;
