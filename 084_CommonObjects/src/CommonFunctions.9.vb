@@ -176,7 +176,7 @@ Partial Public Class CommonFunctions
    Public Shared Function SetSetting(SettingName As String, SettingValue As String) As Boolean
       Try
          Dim eMsg As String = ""
-         Dim updateSql As String = "EXEC SaveSetting " & xNullFunctions.sNull(SettingName) & ", " & xNullFunctions.sNull(SettingValue)
+         Dim updateSql As String = "EXEC SaveSetting " & xNullFunctions.sNull(SettingName, 1) & ", " & xNullFunctions.sNull(SettingValue, 1)
          DT.ExecuteSQL(updateSql, eMsg)
       Catch ex As Exception
          ' False is returned only when an exception is thrown.
