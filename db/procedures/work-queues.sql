@@ -704,3 +704,27 @@ BEGIN
     RETURNING ChecklistItemID INTO NewID;
   END IF;
 END $$;
+
+-- frmViolation: "EXEC [GetNextViolationNumber] '<client code>', '<group code>', <ClientID>, <year>" -> the next violation
+-- number of the association and year: client code, group code, year and a running number (scalar).
+CREATE OR REPLACE FUNCTION GetNextViolationNumber(p_ClientCode varchar, p_GroupCode varchar, p_ClientID integer, p_Year integer)
+RETURNS TABLE (ViolationNumber varchar)
+LANGUAGE sql STABLE AS $$
+  WITH pre AS (SELECT concat_ws('-', nullif(trim($1), ''), nullif(trim($2), ''), $4::text) || '-' AS p)
+  SELECT (pre.p || lpad((coalesce(max(substr(v.ViolationNumber, length(pre.p) + 1)::integer), 0) + 1)::text, 4, '0'))::varchar
+  FROM pre LEFT JOIN Violations v ON v.ClientID = $3 AND left(v.ViolationNumber, length(pre.p)) = pre.p
+       AND substr(v.ViolationNumber, length(pre.p) + 1) ~ '^[0-9]+$'
+  GROUP BY pre.p
+$$;
+
+-- frmProblem: "EXEC GetNextWorkOrderNumber '<client code>', '<group code>', <ClientID>, <year>" -> the next work order
+-- number of the association and year, made as the violation numbers are (scalar).
+CREATE OR REPLACE FUNCTION GetNextWorkOrderNumber(p_ClientCode varchar, p_GroupCode varchar, p_ClientID integer, p_Year integer)
+RETURNS TABLE (WorkOrderNumber varchar)
+LANGUAGE sql STABLE AS $$
+  WITH pre AS (SELECT concat_ws('-', nullif(trim($1), ''), nullif(trim($2), ''), $4::text) || '-' AS p)
+  SELECT (pre.p || lpad((coalesce(max(substr(m.WorkOrderNumber, length(pre.p) + 1)::integer), 0) + 1)::text, 4, '0'))::varchar
+  FROM pre LEFT JOIN MaintenanceProblems m ON m.ClientID = $3 AND left(m.WorkOrderNumber, length(pre.p)) = pre.p
+       AND substr(m.WorkOrderNumber, length(pre.p) + 1) ~ '^[0-9]+$'
+  GROUP BY pre.p
+$$;
