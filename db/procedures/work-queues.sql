@@ -728,3 +728,32 @@ LANGUAGE sql STABLE AS $$
        AND substr(m.WorkOrderNumber, length(pre.p) + 1) ~ '^[0-9]+$'
   GROUP BY pre.p
 $$;
+
+-- frmDXViolationViewer.UpdateViolation: "[CheckUpdateViolationRows]" -> the server setting (SettingValue, 1 = on) that lets
+-- the viewer refresh edited violations' rows in place; kept in Settings under the procedure's name.
+CREATE OR REPLACE FUNCTION CheckUpdateViolationRows() RETURNS TABLE (SettingValue text)
+LANGUAGE sql STABLE AS $$
+  SELECT s.SettingValue FROM Settings s WHERE s.SettingName = 'CheckUpdateViolationRows' ORDER BY s.SettingID LIMIT 1
+$$;
+
+-- frmDXMaintenanceViewer.UpdateMaintenanceProblem: "[CheckUpdateProblemRows]" -> the same for work orders.
+CREATE OR REPLACE FUNCTION CheckUpdateProblemRows() RETURNS TABLE (SettingValue text)
+LANGUAGE sql STABLE AS $$
+  SELECT s.SettingValue FROM Settings s WHERE s.SettingName = 'CheckUpdateProblemRows' ORDER BY s.SettingID LIMIT 1
+$$;
+
+-- frmDXViolationViewer: "EXEC [GetLastViolationTemplateName] <ViolationID>" -> the template name of the violation's last
+-- printed letter (scalar).
+CREATE OR REPLACE FUNCTION GetLastViolationTemplateName(p_ViolationID integer) RETURNS TABLE (Name varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT t.Name::varchar FROM PrintedDocuments d JOIN Templates t ON t.TemplateID = d.TemplateID
+  WHERE d.RefType = 5 AND d.RefID = $1 AND NOT d.IsDeleted ORDER BY d.PDocID DESC LIMIT 1
+$$;
+
+-- frmDXMaintenanceViewer: "EXEC [GetLastProblemTemplateName] <ProblemID>" -> the template name of the work order's last
+-- printed document (scalar).
+CREATE OR REPLACE FUNCTION GetLastProblemTemplateName(p_ProblemID integer) RETURNS TABLE (Name varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT t.Name::varchar FROM PrintedDocuments d JOIN Templates t ON t.TemplateID = d.TemplateID
+  WHERE d.RefType = 6 AND d.RefID = $1 AND NOT d.IsDeleted ORDER BY d.PDocID DESC LIMIT 1
+$$;
