@@ -757,3 +757,30 @@ LANGUAGE sql STABLE AS $$
   SELECT t.Name::varchar FROM PrintedDocuments d JOIN Templates t ON t.TemplateID = d.TemplateID
   WHERE d.RefType = 6 AND d.RefID = $1 AND NOT d.IsDeleted ORDER BY d.PDocID DESC LIMIT 1
 $$;
+
+-- The reprint of a work order's or request's letters: the documents printed for a reference (RefType, RefID)
+-- from a template, newest first, with the printing date and the template's name (DisplayName).
+DROP TYPE IF EXISTS PrintedDocRow CASCADE;
+CREATE TYPE PrintedDocRow AS (PDocID integer, RefType integer, RefID integer, TemplateID integer, RecipientType integer,
+  RecipientID integer, DateCreated timestamp, DisplayName varchar);
+
+CREATE OR REPLACE FUNCTION PrintedDocRows(p_RefType integer, p_RefID integer, p_TemplateID integer) RETURNS SETOF PrintedDocRow
+LANGUAGE sql STABLE AS $$
+  SELECT d.PDocID, d.RefType, d.RefID, d.TemplateID, d.RecipientType, d.RecipientID, d.DateCreated, t.Name::varchar
+  FROM PrintedDocuments d LEFT JOIN Templates t ON t.TemplateID = d.TemplateID
+  WHERE d.RefType = $1 AND d.RefID = $2 AND d.TemplateID = $3 AND NOT d.IsDeleted
+  ORDER BY d.DateCreated DESC, d.PDocID DESC
+$$;
+
+-- frmProblem / frmArchitectural: "EXEC [GetPreviouslyPrintedDocIDs] <RefType>, <RefID>, <TemplateID>".
+CREATE OR REPLACE FUNCTION GetPreviouslyPrintedDocIDs(p_RefType integer, p_RefID integer, p_TemplateID integer) RETURNS SETOF PrintedDocRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM PrintedDocRows($1, $2, $3) $$;
+
+-- frmProblem: "EXEC GetPreviouslyPrintedDocID <RefType>, <RefID>, <TemplateID>" (the same list).
+CREATE OR REPLACE FUNCTION GetPreviouslyPrintedDocID(p_RefType integer, p_RefID integer, p_TemplateID integer) RETURNS SETOF PrintedDocRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM PrintedDocRows($1, $2, $3) $$;
+
+-- frmProblem: "EXEC [GetPreviouslyPrintedDocFromID] <RefType>, <RefID>, <TemplateID>, <PDocID>" -> that printed document
+-- when it belongs to the reference and template.
+CREATE OR REPLACE FUNCTION GetPreviouslyPrintedDocFromID(p_RefType integer, p_RefID integer, p_TemplateID integer, p_PDocID integer) RETURNS SETOF PrintedDocRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM PrintedDocRows($1, $2, $3) r WHERE r.PDocID = $4 $$;

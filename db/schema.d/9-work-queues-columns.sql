@@ -154,3 +154,7 @@ ALTER TABLE ARC_Stages ADD COLUMN IF NOT EXISTS AllowHold boolean NOT NULL DEFAU
 ALTER TABLE ARC_Stages ADD COLUMN IF NOT EXISTS DefaultStatusID integer;
 ALTER TABLE ARC_Stages ADD COLUMN IF NOT EXISTS CreatedBy integer;
 ALTER TABLE ARC_Stages ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+-- When a document was printed (the reprint pickers show DateCreated).
+CREATE TABLE IF NOT EXISTS PrintedDocuments (PDocID serial PRIMARY KEY);
+ALTER TABLE PrintedDocuments ADD COLUMN IF NOT EXISTS DateCreated timestamp DEFAULT now();
