@@ -784,3 +784,27 @@ LANGUAGE sql STABLE AS $$ SELECT * FROM PrintedDocRows($1, $2, $3) $$;
 -- when it belongs to the reference and template.
 CREATE OR REPLACE FUNCTION GetPreviouslyPrintedDocFromID(p_RefType integer, p_RefID integer, p_TemplateID integer, p_PDocID integer) RETURNS SETOF PrintedDocRow
 LANGUAGE sql STABLE AS $$ SELECT * FROM PrintedDocRows($1, $2, $3) r WHERE r.PDocID = $4 $$;
+
+-- frmEmailAlert / Email: "EXEC GetEmailAlertCategoryID <recipient's object type>, <RefID>" -> the "Email Alert" note
+-- category of the note type the recipient's notes take (contact 24: primary contact 33; vendor 14: vendor primary 34;
+-- association contact 25: client 2), added when the type has none (scalar).
+CREATE OR REPLACE FUNCTION GetEmailAlertCategoryID(p_Type integer, p_RefID integer) RETURNS TABLE (CategoryID integer)
+LANGUAGE plpgsql AS $$
+DECLARE v_nt integer := CASE p_Type WHEN 24 THEN 33 WHEN 14 THEN 34 WHEN 25 THEN 2 END;
+        v_id integer;
+BEGIN
+  IF v_nt IS NULL THEN CategoryID := 0; RETURN NEXT; RETURN; END IF;
+  SELECT c.CategoryID INTO v_id FROM NoteCategories c WHERE c.NoteType = v_nt AND c.CategoryName = 'Email Alert' AND NOT c.IsDeleted
+  ORDER BY c.CategoryID LIMIT 1;
+  IF v_id IS NULL THEN
+    INSERT INTO NoteCategories (NoteType, CategoryName) VALUES (v_nt, 'Email Alert') RETURNING NoteCategories.CategoryID INTO v_id;
+  END IF;
+  CategoryID := v_id;
+  RETURN NEXT;
+END $$;
+
+-- frmEmailAlert / Email: "GetUnitAccountIDFromContactID @ContactID" -> the contact's (first) owner account (scalar).
+CREATE OR REPLACE FUNCTION GetUnitAccountIDFromContactID(p_ContactID integer) RETURNS TABLE (UnitAccountID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT l.UnitAccountID FROM LinkContactToUnitAccount l WHERE l.ContactID = $1 ORDER BY l.UnitAccountID LIMIT 1
+$$;
