@@ -808,3 +808,34 @@ CREATE OR REPLACE FUNCTION GetUnitAccountIDFromContactID(p_ContactID integer) RE
 LANGUAGE sql STABLE AS $$
   SELECT l.UnitAccountID FROM LinkContactToUnitAccount l WHERE l.ContactID = $1 ORDER BY l.UnitAccountID LIMIT 1
 $$;
+
+-- Mailing labels (frmArchitectural, frmDXArchitecturalViewer, frmDXViolationViewer): "GetAddressLabelInfoForContactID
+-- @ContactID, @Option" -> the contact's name and mailing address, with the address of the contact's home beside it
+-- (Unit... columns) for labels that go to the home.
+CREATE OR REPLACE FUNCTION GetAddressLabelInfoForContactID(p_ContactID integer, p_Option integer)
+RETURNS TABLE (ContactID integer, DisplayName varchar, FirstName1 varchar, LastName1 varchar, Entity varchar, InCareOf varchar,
+  Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar, UnitNumber varchar, Country varchar,
+  UnitAddress1 varchar, UnitAddress2 varchar, UnitCity varchar, UnitState varchar, UnitZipCode varchar, UnitUnitNumber varchar,
+  UnitCountry varchar, AccountNumber varchar, LotNumber varchar, ClientCode varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ContactID, c.DisplayName::varchar, c.FirstName1::varchar, c.LastName1::varchar, c.Entity::varchar, c.InCareOf::varchar,
+         c.Address1::varchar, c.Address2::varchar, c.City::varchar, c.State::varchar, c.ZipCode::varchar, c.UnitNumber::varchar, c.Country::varchar,
+         u.Address1::varchar, u.Address2::varchar, u.City::varchar, u.State::varchar, u.ZipCode::varchar, u.UnitNumber::varchar, u.Country::varchar,
+         ua.AccountNumber::varchar, u.LotNumber::varchar, cl.ClientCode::varchar
+  FROM Contacts c
+  LEFT JOIN LATERAL (SELECT l.UnitAccountID FROM LinkContactToUnitAccount l WHERE l.ContactID = c.ContactID ORDER BY l.UnitAccountID LIMIT 1) l ON true
+  LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = coalesce(l.UnitAccountID, c.UnitAccountID)
+  LEFT JOIN Units u ON u.UnitID = coalesce(ua.UnitID, c.UnitID)
+  LEFT JOIN Clients cl ON cl.ClientID = u.ClientID
+  WHERE c.ContactID = $1
+$$;
+
+-- frmDXMaintenanceViewer: "EXEC GetAddressLabelInfoForVendorID <VendorID>, 0" -> the vendor's name and address for a label.
+CREATE OR REPLACE FUNCTION GetAddressLabelInfoForVendorID(p_VendorID integer, p_Option integer)
+RETURNS TABLE (VendorID integer, DisplayName varchar, Name varchar, Address1 varchar, Address2 varchar, City varchar, State varchar,
+  ZipCode varchar, Country varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT v.VendorID, coalesce(v.CompanyName, v.VendorName)::varchar, v.VendorName::varchar, v.Address1::varchar, v.Address2::varchar,
+         v.City::varchar, v.State::varchar, v.Zip::varchar, v.Country::varchar
+  FROM Vendors v WHERE v.VendorID = $1
+$$;
