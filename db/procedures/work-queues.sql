@@ -839,3 +839,33 @@ LANGUAGE sql STABLE AS $$
          v.City::varchar, v.State::varchar, v.Zip::varchar, v.Country::varchar
   FROM Vendors v WHERE v.VendorID = $1
 $$;
+
+-- EmailSetting.Save: "SaveEmailSetting" (@NewID out) adds or changes an e-mail setting.
+CREATE OR REPLACE FUNCTION SaveEmailSetting(p_EmailSettingID integer, p_IsGlobal boolean, p_ClientID integer, p_EmailType integer,
+  p_FromEmail varchar, p_FromDomain varchar, p_FromDisplayName varchar, p_ReplyToEmail varchar, p_ReplyToDisplayName varchar,
+  p_UseManager boolean, p_CcAddresses text, p_Subject text, p_Body text, p_ReturnReceipt boolean, p_EmployeeID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_EmailSettingID, 0) > 0 THEN
+    UPDATE EmailSettings SET IsGlobal = coalesce(p_IsGlobal, false), ClientID = p_ClientID, EmailType = p_EmailType, FromEmail = p_FromEmail,
+      FromDomain = p_FromDomain, FromDisplayName = p_FromDisplayName, ReplyToEmail = p_ReplyToEmail, ReplyToDisplayName = p_ReplyToDisplayName,
+      UseManager = coalesce(p_UseManager, false), CcAddresses = p_CcAddresses, Subject = p_Subject, Body = p_Body,
+      ReturnReceipt = coalesce(p_ReturnReceipt, false), EmployeeID = p_EmployeeID
+    WHERE EmailSettingID = p_EmailSettingID;
+    NewID := p_EmailSettingID;
+  ELSE
+    INSERT INTO EmailSettings (IsGlobal, ClientID, EmailType, FromEmail, FromDomain, FromDisplayName, ReplyToEmail, ReplyToDisplayName,
+      UseManager, CcAddresses, Subject, Body, ReturnReceipt, EmployeeID)
+    VALUES (coalesce(p_IsGlobal, false), p_ClientID, p_EmailType, p_FromEmail, p_FromDomain, p_FromDisplayName, p_ReplyToEmail,
+      p_ReplyToDisplayName, coalesce(p_UseManager, false), p_CcAddresses, p_Subject, p_Body, coalesce(p_ReturnReceipt, false), p_EmployeeID)
+    RETURNING EmailSettingID INTO NewID;
+  END IF;
+END $$;
+
+-- Email.GetEmailSetting: "GetEmailSetting @EmailType, @IsGlobal, @EmployeeID" -> the global setting of the e-mail type,
+-- or the employee's own.
+CREATE OR REPLACE FUNCTION GetEmailSetting(p_EmailType integer, p_IsGlobal boolean, p_EmployeeID integer) RETURNS SETOF EmailSettings
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM EmailSettings s WHERE s.EmailType = $1 AND s.IsGlobal = coalesce($2, false) AND ($2 OR s.EmployeeID = $3)
+  ORDER BY s.EmailSettingID DESC
+$$;

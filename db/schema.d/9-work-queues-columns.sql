@@ -158,3 +158,21 @@ ALTER TABLE ARC_Stages ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAU
 -- When a document was printed (the reprint pickers show DateCreated).
 CREATE TABLE IF NOT EXISTS PrintedDocuments (PDocID serial PRIMARY KEY);
 ALTER TABLE PrintedDocuments ADD COLUMN IF NOT EXISTS DateCreated timestamp DEFAULT now();
+
+-- E-mail settings, global or an employee's, by e-mail type (SaveEmailSetting, GetEmailSetting).
+CREATE TABLE IF NOT EXISTS EmailSettings (EmailSettingID serial PRIMARY KEY);
+ALTER TABLE EmailSettings ADD COLUMN IF NOT EXISTS IsGlobal boolean NOT NULL DEFAULT false;
+ALTER TABLE EmailSettings ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE EmailSettings ADD COLUMN IF NOT EXISTS CustomerID integer;
+ALTER TABLE EmailSettings ADD COLUMN IF NOT EXISTS EmailType integer;
+ALTER TABLE EmailSettings ADD COLUMN IF NOT EXISTS FromEmail varchar;
+ALTER TABLE EmailSettings ADD COLUMN IF NOT EXISTS FromDomain varchar;
+ALTER TABLE EmailSettings ADD COLUMN IF NOT EXISTS FromDisplayName varchar;
+ALTER TABLE EmailSettings ADD COLUMN IF NOT EXISTS ReplyToEmail varchar;
+ALTER TABLE EmailSettings ADD COLUMN IF NOT EXISTS ReplyToDisplayName varchar;
+ALTER TABLE EmailSettings ADD COLUMN IF NOT EXISTS UseManager boolean NOT NULL DEFAULT false;
+ALTER TABLE EmailSettings ADD COLUMN IF NOT EXISTS CcAddresses text;
+ALTER TABLE EmailSettings ADD COLUMN IF NOT EXISTS Subject text;
+ALTER TABLE EmailSettings ADD COLUMN IF NOT EXISTS Body text;
+ALTER TABLE EmailSettings ADD COLUMN IF NOT EXISTS ReturnReceipt boolean NOT NULL DEFAULT false;
+ALTER TABLE EmailSettings ADD COLUMN IF NOT EXISTS EmployeeID integer;
