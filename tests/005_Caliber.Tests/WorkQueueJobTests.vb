@@ -131,4 +131,19 @@ Public Class WorkQueueJobTests
                 End Sub)
     End Sub
 
+    ' E-mail settings: an employee's saved setting of an e-mail type is the one the e-mail library
+    ' sends with.
+    <Fact>
+    Public Sub ASavedEmailSetting_IsTheOneTheLibraryReads()
+        Dim er As String = ""
+        Dim cp As New CaliberData.ConnectionParameters(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, SharedObjects.Globals.gUsr)
+        Dim setting As New EmailLibrary.Classes.EmailSetting(CInt(EmailLibrary.Email.EmailSettingTypes.Compliance), False, 1) With {
+            .FromEmail = "compliance@willowcreek.test", .FromDisplayName = "Willow Creek Compliance"}
+        Assert.True(setting.Save(cp, er), er)
+        Dim isNew As Boolean = True
+        Dim read = EmailLibrary.Email.GetEmailSetting(cp, EmailLibrary.Email.EmailSettingTypes.Compliance, False, 1, isNew, er)
+        Assert.False(isNew)
+        Assert.Equal("compliance@willowcreek.test", read.FromEmail)
+    End Sub
+
 End Class
