@@ -869,3 +869,46 @@ LANGUAGE sql STABLE AS $$
   SELECT * FROM EmailSettings s WHERE s.EmailType = $1 AND s.IsGlobal = coalesce($2, false) AND ($2 OR s.EmployeeID = $3)
   ORDER BY s.EmailSettingID DESC
 $$;
+
+-- Email.GetManagerMailAddress: "EXEC GetEmployeeAssignment 0, <RefType>, <RefID>" -> the employee assigned to the
+-- reference with the assignment type (0: the manager), with Email and DisplayName.
+CREATE OR REPLACE FUNCTION GetEmployeeAssignment(p_AssignmentType integer, p_RefType integer, p_RefID integer)
+RETURNS TABLE (EmployeeID integer, Email varchar, DisplayName text)
+LANGUAGE sql STABLE AS $$
+  SELECT e.EmployeeID, e.Email::varchar, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, ''))
+  FROM EmployeeAssignments a JOIN Employees e ON e.EmployeeID = a.EmployeeID
+  WHERE a.AssignmentType = $1 AND a.RefType = $2 AND a.RefID = $3 AND NOT a.IsDeleted AND NOT e.IsDeleted
+  ORDER BY a.AssignmentID
+$$;
+
+-- frmPropagate: "EXEC PropagateEmailSetting <SettingID>, <from>, <reply-to>, <cc>, <return receipt>, <subject>, <body>,
+-- <global>, <EmailType>, <UserID>" copies the chosen parts (1 copies, 0 skips) of a setting onto the global setting of
+-- the e-mail type, or the user's own, adding it when missing.
+CREATE OR REPLACE FUNCTION PropagateEmailSetting(p_SettingID integer, p_From integer, p_ReplyTo integer, p_Cc integer, p_ReturnReceipt integer,
+  p_Subject integer, p_Body integer, p_Global integer, p_EmailType integer, p_UserID integer) RETURNS void
+LANGUAGE plpgsql AS $$
+DECLARE s EmailSettings%ROWTYPE;
+        v_target integer;
+BEGIN
+  SELECT * INTO s FROM EmailSettings WHERE EmailSettingID = p_SettingID;
+  IF NOT FOUND THEN RETURN; END IF;
+  SELECT t.EmailSettingID INTO v_target FROM EmailSettings t
+  WHERE t.EmailType = p_EmailType AND t.IsGlobal = (p_Global <> 0) AND (p_Global <> 0 OR t.EmployeeID = p_UserID) AND t.EmailSettingID <> p_SettingID
+  ORDER BY t.EmailSettingID DESC LIMIT 1;
+  IF v_target IS NULL THEN
+    INSERT INTO EmailSettings (IsGlobal, EmailType, EmployeeID, ClientID, FromDomain) VALUES (p_Global <> 0, p_EmailType, p_UserID, s.ClientID, s.FromDomain)
+    RETURNING EmailSettingID INTO v_target;
+  END IF;
+  UPDATE EmailSettings t SET
+    FromEmail = CASE WHEN p_From <> 0 THEN s.FromEmail ELSE t.FromEmail END,
+    FromDomain = CASE WHEN p_From <> 0 THEN s.FromDomain ELSE t.FromDomain END,
+    FromDisplayName = CASE WHEN p_From <> 0 THEN s.FromDisplayName ELSE t.FromDisplayName END,
+    UseManager = CASE WHEN p_From <> 0 THEN s.UseManager ELSE t.UseManager END,
+    ReplyToEmail = CASE WHEN p_ReplyTo <> 0 THEN s.ReplyToEmail ELSE t.ReplyToEmail END,
+    ReplyToDisplayName = CASE WHEN p_ReplyTo <> 0 THEN s.ReplyToDisplayName ELSE t.ReplyToDisplayName END,
+    CcAddresses = CASE WHEN p_Cc <> 0 THEN s.CcAddresses ELSE t.CcAddresses END,
+    ReturnReceipt = CASE WHEN p_ReturnReceipt <> 0 THEN s.ReturnReceipt ELSE t.ReturnReceipt END,
+    Subject = CASE WHEN p_Subject <> 0 THEN s.Subject ELSE t.Subject END,
+    Body = CASE WHEN p_Body <> 0 THEN s.Body ELSE t.Body END
+  WHERE t.EmailSettingID = v_target;
+END $$;
