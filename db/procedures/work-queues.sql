@@ -912,3 +912,11 @@ BEGIN
     Body = CASE WHEN p_Body <> 0 THEN s.Body ELSE t.Body END
   WHERE t.EmailSettingID = v_target;
 END $$;
+
+-- frmSendLetter2: "EXEC GetEmailAddressesForRefTypeAndRefID <RecipientType>, <RecipientID>" -> the recipient's e-mail
+-- addresses, the primary first.
+CREATE OR REPLACE FUNCTION GetEmailAddressesForRefTypeAndRefID(p_RefType integer, p_RefID integer) RETURNS SETOF Emails
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Emails e WHERE e.RefType = $1 AND e.RefID = $2 AND NOT e.IsDeleted AND coalesce(e.Email, '') <> ''
+  ORDER BY e.IsPrimary DESC NULLS LAST, e.EmailID
+$$;
