@@ -920,3 +920,25 @@ LANGUAGE sql STABLE AS $$
   SELECT * FROM Emails e WHERE e.RefType = $1 AND e.RefID = $2 AND NOT e.IsDeleted AND coalesce(e.Email, '') <> ''
   ORDER BY e.IsPrimary DESC NULLS LAST, e.EmailID
 $$;
+
+-- frmCCRs / frmCCRLink: "EXEC LoadCCRs <ClientID>" -> the association's CC&Rs, in code order.
+CREATE OR REPLACE FUNCTION LoadCCRs(p_ClientID integer) RETURNS SETOF CCRs
+LANGUAGE sql STABLE AS $$ SELECT * FROM CCRs c WHERE c.ClientID = $1 AND NOT c.IsDeleted ORDER BY c.Code, c.CCRID $$;
+
+-- frmCCRLink: "EXEC GetCCRForKBItem <ClientID>, <KBItemID>" -> the CC&R the association ties to the knowledge-base item.
+CREATE OR REPLACE FUNCTION GetCCRForKBItem(p_ClientID integer, p_KBItemID integer) RETURNS SETOF CCRs
+LANGUAGE sql STABLE AS $$
+  SELECT c.* FROM CCRAssignments a JOIN CCRs c ON c.CCRID = a.CCRID AND NOT c.IsDeleted WHERE a.ClientID = $1 AND a.KBItemID = $2
+$$;
+
+-- frmCCRLink: "EXEC SaveCCRAssignment <CCRID>, <ClientID>, <KBItemID>" ties the CC&R to the item for the association
+-- (in place of any earlier one).
+CREATE OR REPLACE FUNCTION SaveCCRAssignment(p_CCRID integer, p_ClientID integer, p_KBItemID integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM CCRAssignments WHERE ClientID = $2 AND KBItemID = $3;
+  INSERT INTO CCRAssignments (CCRID, ClientID, KBItemID) VALUES ($1, $2, $3);
+$$;
+
+-- frmCCRLink: "EXEC DeleteCCRAssignment <ClientID>, <KBItemID>" unties the item's CC&R for the association.
+CREATE OR REPLACE FUNCTION DeleteCCRAssignment(p_ClientID integer, p_KBItemID integer) RETURNS void
+LANGUAGE sql AS $$ DELETE FROM CCRAssignments WHERE ClientID = $1 AND KBItemID = $2 $$;
