@@ -942,3 +942,7 @@ $$;
 -- frmCCRLink: "EXEC DeleteCCRAssignment <ClientID>, <KBItemID>" unties the item's CC&R for the association.
 CREATE OR REPLACE FUNCTION DeleteCCRAssignment(p_ClientID integer, p_KBItemID integer) RETURNS void
 LANGUAGE sql AS $$ DELETE FROM CCRAssignments WHERE ClientID = $1 AND KBItemID = $2 $$;
+
+-- frmRecurringWorkOrders / frmProblem: "EXEC LoadRecurringWOCategories" -> the recurring work order categories (CategoryID, Category).
+CREATE OR REPLACE FUNCTION LoadRecurringWOCategories() RETURNS SETOF RecurringWOCategories
+LANGUAGE sql STABLE AS $$ SELECT * FROM RecurringWOCategories c WHERE NOT c.IsDeleted ORDER BY c.Category, c.CategoryID $$;
