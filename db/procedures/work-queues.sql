@@ -946,3 +946,18 @@ LANGUAGE sql AS $$ DELETE FROM CCRAssignments WHERE ClientID = $1 AND KBItemID =
 -- frmRecurringWorkOrders / frmProblem: "EXEC LoadRecurringWOCategories" -> the recurring work order categories (CategoryID, Category).
 CREATE OR REPLACE FUNCTION LoadRecurringWOCategories() RETURNS SETOF RecurringWOCategories
 LANGUAGE sql STABLE AS $$ SELECT * FROM RecurringWOCategories c WHERE NOT c.IsDeleted ORDER BY c.Category, c.CategoryID $$;
+
+-- ProblemStatus.Save (maintenance statuses): "[SaveProblemStatus]" (@NewID out) adds or changes a work order status
+-- (a deleted one is flagged).
+CREATE OR REPLACE FUNCTION SaveProblemStatus(p_StatusID integer, p_StatusText varchar, p_BaseType integer, p_IsDeleted boolean, p_UserID integer,
+  OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_StatusID, 0) > 0 THEN
+    UPDATE ProblemStatuses SET Status = p_StatusText, BaseType = coalesce(p_BaseType, 0), IsDeleted = coalesce(p_IsDeleted, false) WHERE StatusID = p_StatusID;
+    NewID := p_StatusID;
+  ELSE
+    INSERT INTO ProblemStatuses (Status, BaseType, IsDeleted) VALUES (p_StatusText, coalesce(p_BaseType, 0), coalesce(p_IsDeleted, false))
+    RETURNING StatusID INTO NewID;
+  END IF;
+END $$;
