@@ -579,3 +579,176 @@ BEGIN
       AND NOT EXISTS (SELECT 1 FROM PostingCodes q WHERE q.ClientID = $2 AND q.PostingCode = p.PostingCode AND NOT q.IsDeleted);
   END IF;
 END $$;
+
+-- Corporate accounting (MCB). frmMCBBillingTypes, frmMCBBillingRecord, frmBillingItem, frmMCBPendingCharges:
+-- the master billing types not flagged deleted.
+CREATE OR REPLACE FUNCTION MCB_LoadBillingTypes()
+RETURNS TABLE (BillingTypeID integer, BillingTypeName text, BillingTypeType integer)
+LANGUAGE sql STABLE AS $$
+  SELECT t.BillingTypeID, t.BillingTypeName, t.BillingTypeType FROM MCBBillingTypes t WHERE NOT t.IsDeleted ORDER BY t.BillingTypeName
+$$;
+
+-- MCBBillingType.Save: inserts (ID 0) or updates a master billing type; IsDeleted flags it; the id comes back in NewID.
+CREATE OR REPLACE FUNCTION MCB_SaveMasterBillingType(BillingTypeID integer, BillingTypeName text, BillingTypeType integer, UserID integer,
+  IsDeleted boolean, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce($1, 0) > 0 THEN
+    UPDATE MCBBillingTypes t SET BillingTypeName = $2, BillingTypeType = $3, IsDeleted = coalesce($5, false), LastModified = LOCALTIMESTAMP, ModifiedBy = $4
+    WHERE t.BillingTypeID = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO MCBBillingTypes (BillingTypeName, BillingTypeType, IsDeleted, CreatedBy) VALUES ($2, $3, coalesce($5, false), $4)
+    RETURNING MCBBillingTypes.BillingTypeID INTO NewID;
+  END IF;
+END $$;
+
+-- frmClientMgmtBilling (ClientID) and frmMCBBilllingItemByPostingCode (ClientID, PostingCodeId: the items
+-- whose AP posting code it is; 0 or absent: all): a client's billing items with their type's name.
+CREATE OR REPLACE FUNCTION MCB_LoadClientBillingItems(ClientID integer, PostingCodeId integer DEFAULT 0)
+RETURNS TABLE (BillingItemID integer, Name text, BillingTypeID integer, BillingType text, ClientID integer, CalcType integer,
+  Description text, FixedAmount numeric(19,4), ItemCount numeric(19,4), Floor numeric(19,4), AmountPer numeric(19,4),
+  GLAccountID integer, CostCenterID integer, StartDate timestamp, EndDate timestamp, ApPostingCodeId integer)
+LANGUAGE sql STABLE AS $$
+  SELECT i.BillingItemID, i.Name, i.BillingTypeID, t.BillingTypeName, i.ClientID, i.CalcType, i.Description, i.FixedAmount, i.ItemCount,
+    i.Floor, i.AmountPer, i.GLAccountID, i.CostCenterID, i.StartDate, i.EndDate, i.ApPostingCodeId
+  FROM MCBBillingItems i LEFT JOIN MCBBillingTypes t ON t.BillingTypeID = i.BillingTypeID
+  WHERE i.ClientID = $1 AND NOT i.IsDeleted AND (coalesce($2, 0) = 0 OR i.ApPostingCodeId = $2)
+  ORDER BY i.Name
+$$;
+
+-- frmMCBCreateCharge: every client's billing items, with the client's name, for the client and item lists.
+CREATE OR REPLACE FUNCTION MCB_LoadClientBillingItemsFull()
+RETURNS TABLE (BillingItemID integer, BillingItemName text, Name text, BillingTypeID integer, BillingType text, ClientID integer,
+  ClientName varchar, CalcType integer, Description text, FixedAmount numeric(19,4), ItemCount numeric(19,4), Floor numeric(19,4),
+  AmountPer numeric(19,4), GLAccountID integer, CostCenterID integer, StartDate timestamp, EndDate timestamp, ApPostingCodeId integer)
+LANGUAGE sql STABLE AS $$
+  SELECT i.BillingItemID, i.Name, i.Name, i.BillingTypeID, t.BillingTypeName, i.ClientID, c.ClientName, i.CalcType, i.Description,
+    i.FixedAmount, i.ItemCount, i.Floor, i.AmountPer, i.GLAccountID, i.CostCenterID, i.StartDate, i.EndDate, i.ApPostingCodeId
+  FROM MCBBillingItems i JOIN Clients c ON c.ClientID = i.ClientID AND NOT c.IsDeleted
+  LEFT JOIN MCBBillingTypes t ON t.BillingTypeID = i.BillingTypeID
+  WHERE NOT i.IsDeleted
+  ORDER BY c.ClientName, i.Name
+$$;
+
+-- MCBBillingItem.Save: inserts (ID 0) or updates a client's billing item; IsDeleted flags it; the id comes
+-- back in NewID. A date of DateTime.MinValue (no date) is kept as null.
+CREATE OR REPLACE FUNCTION MCB_SaveBillingItem(BillingItemID integer, BillingItemName text, Description text, BillingTypeID integer,
+  ClientID integer, CalcType integer, Amount numeric, AmountPer numeric, Quantity numeric, Floor numeric, GLAccountID integer,
+  CostCenterID integer, StartDate timestamp, EndDate timestamp, IsDeleted boolean, UserID integer, ApPostingCodeId integer,
+  INOUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce($1, 0) > 0 THEN
+    UPDATE MCBBillingItems i SET Name = $2, Description = $3, BillingTypeID = coalesce($4, 0), ClientID = coalesce($5, 0),
+      CalcType = coalesce($6, 0), FixedAmount = coalesce($7, 0), AmountPer = coalesce($8, 0), ItemCount = coalesce($9, 0),
+      Floor = coalesce($10, 0), GLAccountID = coalesce($11, 0), CostCenterID = coalesce($12, 0),
+      StartDate = CASE WHEN $13 > '1900-01-01' THEN $13 END, EndDate = CASE WHEN $14 > '1900-01-01' THEN $14 END,
+      IsDeleted = coalesce($15, false), ModifiedBy = $16, LastModified = LOCALTIMESTAMP, ApPostingCodeId = coalesce($17, 0)
+    WHERE i.BillingItemID = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO MCBBillingItems (Name, Description, BillingTypeID, ClientID, CalcType, FixedAmount, AmountPer, ItemCount, Floor,
+      GLAccountID, CostCenterID, StartDate, EndDate, IsDeleted, CreatedBy, ApPostingCodeId)
+    VALUES ($2, $3, coalesce($4, 0), coalesce($5, 0), coalesce($6, 0), coalesce($7, 0), coalesce($8, 0), coalesce($9, 0), coalesce($10, 0),
+      coalesce($11, 0), coalesce($12, 0), CASE WHEN $13 > '1900-01-01' THEN $13 END, CASE WHEN $14 > '1900-01-01' THEN $14 END,
+      coalesce($15, false), $16, coalesce($17, 0))
+    RETURNING MCBBillingItems.BillingItemID INTO NewID;
+  END IF;
+END $$;
+
+-- frmMCBBillingRecords: the recurring billing records not flagged deleted.
+CREATE OR REPLACE FUNCTION MCB_LoadBillingRecords()
+RETURNS TABLE (BillingRecordID integer, Name text, PostingCodeID integer, TAcctID integer, Description text, BillingTypeID integer,
+  PostingDay integer, Frequency integer, CostCenterID integer, Amount numeric(19,4), Rounding integer)
+LANGUAGE sql STABLE AS $$
+  SELECT r.BillingRecordID, r.Name, r.PostingCodeID, r.TAcctID, r.Description, r.BillingTypeID, r.PostingDay, r.Frequency, r.CostCenterID,
+    r.Amount, r.Rounding
+  FROM MCBBillingRecords r WHERE NOT r.IsDeleted ORDER BY r.Name
+$$;
+
+-- MCBBillingRecord.Save: inserts (ID 0) or updates a billing record; IsDeleted (sent as a number) flags it;
+-- the id comes back in NewID.
+CREATE OR REPLACE FUNCTION MCB_SaveBillingRecord(BillingRecordID integer, Name text, PostingCodeID integer, TAcctID integer,
+  Description text, BillingTypeID integer, PostingDay integer, Frequency integer, CostCenterID integer, IsDeleted bigint,
+  UserID integer, INOUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce($1, 0) > 0 THEN
+    UPDATE MCBBillingRecords r SET Name = $2, PostingCodeID = coalesce($3, 0), TAcctID = coalesce($4, 0), Description = $5,
+      BillingTypeID = coalesce($6, 0), PostingDay = coalesce($7, 1), Frequency = coalesce($8, 0), CostCenterID = coalesce($9, 0),
+      IsDeleted = coalesce($10, 0) <> 0, ModifiedBy = $11, LastModified = LOCALTIMESTAMP
+    WHERE r.BillingRecordID = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO MCBBillingRecords (Name, PostingCodeID, TAcctID, Description, BillingTypeID, PostingDay, Frequency, CostCenterID, IsDeleted, CreatedBy)
+    VALUES ($2, coalesce($3, 0), coalesce($4, 0), $5, coalesce($6, 0), coalesce($7, 1), coalesce($8, 0), coalesce($9, 0), coalesce($10, 0) <> 0, $11)
+    RETURNING MCBBillingRecords.BillingRecordID INTO NewID;
+  END IF;
+END $$;
+
+-- MCBCharge.Save: inserts (ID 0) or updates a charge and writes a history row; an empty CancellationReason
+-- keeps the one it has. The id comes back in NewID.
+CREATE OR REPLACE FUNCTION MCB_SaveCharge(ChargeId integer, ClientId integer, BillingItemID integer, Status integer, Details text,
+  Amount numeric, AmountPer numeric, Quantity integer, Floor integer, UserID integer, CancellationReason text, ChargedBy integer,
+  INOUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce($1, 0) > 0 THEN
+    UPDATE MCBCharges c SET ClientId = $2, BillingItemID = $3, Status = coalesce($4, 0), Details = $5, Amount = coalesce($6, 0),
+      AmountPer = coalesce($7, 0), Quantity = coalesce($8, 0), Floor = coalesce($9, 0), ModifiedBy = $10, LastModified = LOCALTIMESTAMP,
+      CancellationReason = coalesce(nullif($11, ''), c.CancellationReason), ChargedBy = coalesce($12, 0)
+    WHERE c.ChargeId = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO MCBCharges (ClientId, BillingItemID, Status, Details, Amount, AmountPer, Quantity, Floor, CreatedBy, CancellationReason, ChargedBy)
+    VALUES ($2, $3, coalesce($4, 0), $5, coalesce($6, 0), coalesce($7, 0), coalesce($8, 0), coalesce($9, 0), $10, nullif($11, ''), coalesce($12, 0))
+    RETURNING MCBCharges.ChargeId INTO NewID;
+  END IF;
+  INSERT INTO MCBChargeHistory (ChargeId, ClientId, BillingItemID, Status, Details, Amount, AmountPer, Quantity, Floor, CancellationReason, ChargedBy, UserID)
+  SELECT c.ChargeId, c.ClientId, c.BillingItemID, c.Status, c.Details, c.Amount, c.AmountPer, c.Quantity, c.Floor, c.CancellationReason, c.ChargedBy, $10
+  FROM MCBCharges c WHERE c.ChargeId = NewID;
+END $$;
+
+-- frmMCBPendingCharges: the charges filtered by charge, client, billing type, charged-by employee (0: all), status
+-- (-1: all) and creation date range; Status is the status's name, StatusId its number, TotalAmount the fixed
+-- amount plus AmountPer for each item above the floor.
+CREATE OR REPLACE FUNCTION MCB_GetCharges(ChargeID integer, ClientId integer, BillingTypeID integer, UserID integer, Status integer,
+  DateInit timestamp, DateEnd timestamp)
+RETURNS TABLE (ChargeId integer, ClientID integer, ClientName varchar, BillingItemID integer, BillingItemName text, BillingTypeID integer,
+  ChargedBy text, ChargedById integer, DateCreated timestamp, Amount numeric(19,4), AmountPer numeric(19,4), Quantity integer,
+  Floor integer, TotalAmount numeric(19,4), Status text, StatusId integer, Notes text, CancellationReason text, CreatedBy integer)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ChargeId, c.ClientId, cl.ClientName, c.BillingItemID, i.Name, i.BillingTypeID,
+    trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')), c.ChargedBy, c.DateCreated, c.Amount, c.AmountPer, c.Quantity,
+    c.Floor, c.Amount + c.AmountPer * greatest(c.Quantity - c.Floor, 0),
+    CASE c.Status WHEN 0 THEN 'Pending Review' WHEN 1 THEN 'Ready to Post' WHEN 2 THEN 'Posted' WHEN 3 THEN 'Cancelled' END,
+    c.Status, c.Details, c.CancellationReason, coalesce(c.CreatedBy, 0)
+  FROM MCBCharges c
+  LEFT JOIN Clients cl ON cl.ClientID = c.ClientId
+  LEFT JOIN MCBBillingItems i ON i.BillingItemID = c.BillingItemID
+  LEFT JOIN Employees e ON e.EmployeeID = c.ChargedBy
+  WHERE (coalesce($1, 0) = 0 OR c.ChargeId = $1) AND (coalesce($2, 0) = 0 OR c.ClientId = $2)
+    AND (coalesce($3, 0) = 0 OR i.BillingTypeID = $3) AND (coalesce($4, 0) = 0 OR c.ChargedBy = $4)
+    AND (coalesce($5, -1) = -1 OR c.Status = $5)
+    AND ($6 IS NULL OR c.DateCreated >= date_trunc('day', $6)) AND ($7 IS NULL OR c.DateCreated < date_trunc('day', $7) + interval '1 day')
+  ORDER BY c.DateCreated DESC, c.ChargeId DESC
+$$;
+
+-- frmMCBChargeHistory: every saved state of one charge, newest first.
+CREATE OR REPLACE FUNCTION MCB_GetChargeHistory(ChargeID integer)
+RETURNS TABLE (ChargeId integer, ClientName varchar, BillingItemName text, AmountPer numeric(19,4), Quantity integer, Amount numeric(19,4),
+  Floor integer, TotalAmount numeric(19,4), Notes text, DateCreated timestamp, "User" text, Status text, StatusId integer, CancellationReason text)
+LANGUAGE sql STABLE AS $$
+  SELECT h.ChargeId, cl.ClientName, i.Name, h.AmountPer, h.Quantity, h.Amount, h.Floor,
+    h.Amount + h.AmountPer * greatest(h.Quantity - h.Floor, 0), h.Details, h.DateCreated,
+    trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')),
+    CASE h.Status WHEN 0 THEN 'Pending Review' WHEN 1 THEN 'Ready to Post' WHEN 2 THEN 'Posted' WHEN 3 THEN 'Cancelled' END,
+    h.Status, h.CancellationReason
+  FROM MCBChargeHistory h
+  LEFT JOIN Clients cl ON cl.ClientID = h.ClientId
+  LEFT JOIN MCBBillingItems i ON i.BillingItemID = h.BillingItemID
+  LEFT JOIN Employees e ON e.EmployeeID = h.UserID
+  WHERE h.ChargeId = $1
+  ORDER BY h.DateCreated DESC, h.HistoryID DESC
+$$;

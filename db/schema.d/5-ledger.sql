@@ -141,3 +141,73 @@ CREATE TABLE IF NOT EXISTS Assets (
   CreatedBy integer, LastModified timestamp, ModifiedBy integer,
   IsDeleted boolean NOT NULL DEFAULT false
 );
+
+-- Corporate accounting (management-company billing): master billing types, the billing items of each
+-- client (billing matrix), recurring billing records, and charges with their history.
+CREATE TABLE IF NOT EXISTS MCBBillingTypes (
+  BillingTypeID serial PRIMARY KEY,
+  BillingTypeName text NOT NULL,
+  BillingTypeType integer NOT NULL DEFAULT 0,
+  CreatedBy integer, DateCreated timestamp DEFAULT LOCALTIMESTAMP, LastModified timestamp, ModifiedBy integer,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+CREATE TABLE IF NOT EXISTS MCBBillingItems (
+  BillingItemID serial PRIMARY KEY,
+  Name text,
+  Description text,
+  BillingTypeID integer NOT NULL DEFAULT 0,
+  ClientID integer NOT NULL DEFAULT 0,
+  CalcType integer NOT NULL DEFAULT 0,
+  FixedAmount numeric(19,4) NOT NULL DEFAULT 0,
+  AmountPer numeric(19,4) NOT NULL DEFAULT 0,
+  ItemCount numeric(19,4) NOT NULL DEFAULT 0,
+  Floor numeric(19,4) NOT NULL DEFAULT 0,
+  GLAccountID integer NOT NULL DEFAULT 0,
+  CostCenterID integer NOT NULL DEFAULT 0,
+  StartDate timestamp, EndDate timestamp,
+  ApPostingCodeId integer NOT NULL DEFAULT 0,
+  CreatedBy integer, DateCreated timestamp DEFAULT LOCALTIMESTAMP, LastModified timestamp, ModifiedBy integer,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+CREATE TABLE IF NOT EXISTS MCBBillingRecords (
+  BillingRecordID serial PRIMARY KEY,
+  Name text,
+  PostingCodeID integer NOT NULL DEFAULT 0,
+  TAcctID integer NOT NULL DEFAULT 0,
+  Description text,
+  BillingTypeID integer NOT NULL DEFAULT 0,
+  PostingDay integer NOT NULL DEFAULT 1,
+  Frequency integer NOT NULL DEFAULT 0,
+  CostCenterID integer NOT NULL DEFAULT 0,
+  Amount numeric(19,4) NOT NULL DEFAULT 0,
+  Rounding integer NOT NULL DEFAULT 0,
+  CreatedBy integer, DateCreated timestamp DEFAULT LOCALTIMESTAMP, LastModified timestamp, ModifiedBy integer,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+CREATE TABLE IF NOT EXISTS MCBCharges (
+  ChargeId serial PRIMARY KEY,
+  ClientId integer NOT NULL DEFAULT 0,
+  BillingItemID integer NOT NULL DEFAULT 0,
+  Status integer NOT NULL DEFAULT 0,
+  Details text,
+  Amount numeric(19,4) NOT NULL DEFAULT 0,
+  AmountPer numeric(19,4) NOT NULL DEFAULT 0,
+  Quantity integer NOT NULL DEFAULT 0,
+  Floor integer NOT NULL DEFAULT 0,
+  CancellationReason text,
+  ChargedBy integer NOT NULL DEFAULT 0,
+  CreatedBy integer, DateCreated timestamp DEFAULT LOCALTIMESTAMP, LastModified timestamp, ModifiedBy integer
+);
+
+-- One row per save of a charge (MCB_GetChargeHistory).
+CREATE TABLE IF NOT EXISTS MCBChargeHistory (
+  HistoryID serial PRIMARY KEY,
+  ChargeId integer NOT NULL,
+  ClientId integer, BillingItemID integer, Status integer, Details text,
+  Amount numeric(19,4), AmountPer numeric(19,4), Quantity integer, Floor integer,
+  CancellationReason text, ChargedBy integer,
+  UserID integer, DateCreated timestamp DEFAULT LOCALTIMESTAMP
+);
