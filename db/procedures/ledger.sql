@@ -752,3 +752,78 @@ LANGUAGE sql STABLE AS $$
   WHERE h.ChargeId = $1
   ORDER BY h.DateCreated DESC, h.HistoryID DESC
 $$;
+
+-- frmBillingItem: the client's expense accounts (0: the master chart's) for a billing item's GL account.
+CREATE OR REPLACE FUNCTION MCB_LoadExpenseGLAccounts(ClientID integer)
+RETURNS TABLE (AccountID integer, Account text, AccountNumber varchar, AccountName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, coalesce(a.AccountNumber, '') || ' - ' || coalesce(a.AccountName, ''), a.AccountNumber, a.AccountName
+  FROM Accounts a JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID AND t.AccountType = 'Expense'
+  WHERE coalesce(a.ClientID, 0) = coalesce($1, 0) AND NOT coalesce(a.IsDeleted, false)
+  ORDER BY a.AccountNumber
+$$;
+
+-- frmBillingItem: the client's cost centers for a billing item.
+CREATE OR REPLACE FUNCTION MCB_LoadCostCenters(ClientID integer)
+RETURNS TABLE (CostCenterID integer, CostCenter varchar, CostCenterNumber integer)
+LANGUAGE sql STABLE AS $$
+  SELECT c.CostCenterID, c.CostCenterName, c.CostCenterNumber FROM CostCenters c
+  WHERE c.ClientID = $1 AND NOT coalesce(c.IsDeleted, false) ORDER BY c.CostCenterNumber, c.CostCenterName
+$$;
+
+-- frmMCBRunBilling, frmSelectMCBClients: the active clients to bill, each unticked (Selected).
+CREATE OR REPLACE FUNCTION MCB_LoadBillingClients()
+RETURNS TABLE (Selected boolean, ClientID integer, ClientName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT false, c.ClientID, c.ClientName FROM Clients c WHERE NOT c.IsDeleted AND NOT c.InActive ORDER BY c.ClientName
+$$;
+
+-- usMCBChargesDashboard: count and total of the charges in each status (of one client when ClientId is given).
+CREATE OR REPLACE FUNCTION MCB_GetChargesDashboardDetails(ClientId integer DEFAULT NULL)
+RETURNS TABLE (Status integer, TotalItems integer, TotalAmount numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT c.Status, count(*)::integer, sum(c.Amount + c.AmountPer * greatest(c.Quantity - c.Floor, 0))
+  FROM MCBCharges c WHERE $1 IS NULL OR c.ClientId = $1
+  GROUP BY c.Status ORDER BY c.Status
+$$;
+
+-- frmMCBRunBilling: the charges ready to post, with their client, billing item and the billing record of
+-- the item's billing type.
+CREATE OR REPLACE FUNCTION MCB_GetReadyToPostCharges()
+RETURNS TABLE (ChargeId integer, ClientID integer, BillingItemID integer, BillingRecordID integer, Amount numeric(19,4),
+  AmountPer numeric(19,4), Quantity integer, Floor integer, Details text)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ChargeId, c.ClientId, c.BillingItemID,
+    coalesce((SELECT r.BillingRecordID FROM MCBBillingRecords r WHERE r.BillingTypeID = i.BillingTypeID AND NOT r.IsDeleted ORDER BY r.BillingRecordID LIMIT 1), 0),
+    c.Amount, c.AmountPer, c.Quantity, c.Floor, c.Details
+  FROM MCBCharges c JOIN MCBBillingItems i ON i.BillingItemID = c.BillingItemID
+  WHERE c.Status = 1
+  ORDER BY c.ClientId, c.ChargeId
+$$;
+
+-- frmMCBRunBilling: once a client's invoice is posted, its ready-to-post charges of that billing item become posted.
+CREATE OR REPLACE FUNCTION MCB_PostCharge(BillingItemID integer, ClientId integer, Amount numeric, AmountPer numeric, Quantity integer,
+  UserId integer) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE MCBCharges c SET Status = 2, ModifiedBy = $6, LastModified = LOCALTIMESTAMP
+  WHERE c.BillingItemID = $1 AND c.ClientId = $2 AND c.Status = 1;
+  INSERT INTO MCBChargeHistory (ChargeId, ClientId, BillingItemID, Status, Details, Amount, AmountPer, Quantity, Floor, CancellationReason, ChargedBy, UserID)
+  SELECT c.ChargeId, c.ClientId, c.BillingItemID, c.Status, c.Details, c.Amount, c.AmountPer, c.Quantity, c.Floor, c.CancellationReason, c.ChargedBy, $6
+  FROM MCBCharges c WHERE c.BillingItemID = $1 AND c.ClientId = $2 AND c.Status = 2 AND c.ModifiedBy = $6 AND c.LastModified = LOCALTIMESTAMP;
+END $$;
+
+-- frmMCBBillingRecord: the clients (with their ids and names), and in a second result set each client's
+-- billing types (the types of its billing items), handed over as two cursors.
+CREATE OR REPLACE FUNCTION MCB_LoadClientsAndBilling()
+RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+BEGIN
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'mcb_loadclientsandbilling_clients') THEN EXECUTE 'CLOSE mcb_loadclientsandbilling_clients'; END IF;
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'mcb_loadclientsandbilling_types') THEN EXECUTE 'CLOSE mcb_loadclientsandbilling_types'; END IF;
+  EXECUTE 'DECLARE mcb_loadclientsandbilling_clients CURSOR WITH HOLD FOR
+    SELECT c.ClientID, c.ClientName FROM Clients c WHERE NOT c.IsDeleted AND NOT c.InActive ORDER BY c.ClientName';
+  EXECUTE 'DECLARE mcb_loadclientsandbilling_types CURSOR WITH HOLD FOR
+    SELECT DISTINCT i.ClientID, i.BillingTypeID FROM MCBBillingItems i WHERE NOT i.IsDeleted ORDER BY i.ClientID, i.BillingTypeID';
+  RETURN NEXT 'mcb_loadclientsandbilling_clients';
+  RETURN NEXT 'mcb_loadclientsandbilling_types';
+END $$;
