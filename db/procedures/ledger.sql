@@ -827,3 +827,26 @@ BEGIN
   RETURN NEXT 'mcb_loadclientsandbilling_clients';
   RETURN NEXT 'mcb_loadclientsandbilling_types';
 END $$;
+
+-- TimeEntry.Save: inserts (TimeID 0) or updates a time entry; IsDeleted flags it; the id comes back in NewID.
+CREATE OR REPLACE FUNCTION TT_SaveTimeEntry(TimeID integer, ClientID integer, TimeSpan integer, EntryDate timestamp, WorkUserID integer,
+  Description text, IsBillable boolean, Status text, TimeTypeID integer, Rate integer, IsDeleted boolean, UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce($1, 0) > 0 THEN
+    UPDATE TimeEntries t SET ClientID = $2, TimeSpan = $3, EntryDate = $4, WorkUserID = $5, Description = $6, IsBillable = coalesce($7, false),
+      Status = $8, TimeTypeID = $9, Rate = $10, IsDeleted = coalesce($11, false), ModifiedBy = $12, LastModified = LOCALTIMESTAMP
+    WHERE t.TimeID = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO TimeEntries (ClientID, TimeSpan, EntryDate, WorkUserID, Description, IsBillable, Status, TimeTypeID, Rate, IsDeleted, CreatedBy)
+    VALUES ($2, $3, $4, $5, $6, coalesce($7, false), $8, $9, $10, coalesce($11, false), $12)
+    RETURNING TimeEntries.TimeID INTO NewID;
+  END IF;
+END $$;
+
+-- TimeEntry.Delete: flags the entry deleted.
+CREATE OR REPLACE FUNCTION TT_DeleteTimeEntry(TimeID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE TimeEntries t SET IsDeleted = true, LastModified = LOCALTIMESTAMP WHERE t.TimeID = $1
+$$;

@@ -15,3 +15,20 @@ ALTER TABLE Batch ADD COLUMN IF NOT EXISTS BatchDate timestamp DEFAULT LOCALTIME
 ALTER TABLE Batch ADD COLUMN IF NOT EXISTS BatchDescription varchar(255);
 ALTER TABLE Batch ADD COLUMN IF NOT EXISTS SupportingText text;
 ALTER TABLE Batch ADD COLUMN IF NOT EXISTS ReportHTML text;
+
+-- Time tracking entries (TT_SaveTimeEntry / TT_DeleteTimeEntry write them; TT_GetTimeEntries reads them).
+CREATE TABLE IF NOT EXISTS TimeEntries (TimeID serial PRIMARY KEY);
+ALTER TABLE TimeEntries ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE TimeEntries ADD COLUMN IF NOT EXISTS TimeSpan integer;
+ALTER TABLE TimeEntries ADD COLUMN IF NOT EXISTS EntryDate timestamp;
+ALTER TABLE TimeEntries ADD COLUMN IF NOT EXISTS WorkUserID integer;
+ALTER TABLE TimeEntries ADD COLUMN IF NOT EXISTS Description text;
+ALTER TABLE TimeEntries ADD COLUMN IF NOT EXISTS IsBillable boolean DEFAULT false;
+ALTER TABLE TimeEntries ADD COLUMN IF NOT EXISTS Status varchar(50);
+ALTER TABLE TimeEntries ADD COLUMN IF NOT EXISTS TimeTypeID integer;
+ALTER TABLE TimeEntries ADD COLUMN IF NOT EXISTS Rate integer;
+ALTER TABLE TimeEntries ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT false;
+ALTER TABLE TimeEntries ADD COLUMN IF NOT EXISTS CreatedBy integer;
+ALTER TABLE TimeEntries ADD COLUMN IF NOT EXISTS DateCreated timestamp DEFAULT LOCALTIMESTAMP;
+ALTER TABLE TimeEntries ADD COLUMN IF NOT EXISTS LastModified timestamp;
+ALTER TABLE TimeEntries ADD COLUMN IF NOT EXISTS ModifiedBy integer;
