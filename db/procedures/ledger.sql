@@ -850,3 +850,51 @@ CREATE OR REPLACE FUNCTION TT_DeleteTimeEntry(TimeID integer) RETURNS void
 LANGUAGE sql AS $$
   UPDATE TimeEntries t SET IsDeleted = true, LastModified = LOCALTIMESTAMP WHERE t.TimeID = $1
 $$;
+
+-- McbMasterClientDefaults.Load: the import definition's billing defaults, one row per client detail with
+-- that client's billing item (its columns null when the item is gone); a header without details gives one row.
+CREATE OR REPLACE FUNCTION MCB_GetImportClientDefaults(ImportDefinitionID integer)
+RETURNS TABLE (ImportClientDefaultId integer, BillingTypeID integer, PostingCodeId integer, BillingTypeName text, PostingCode varchar,
+  TAcctID integer, TransactionAccount varchar, CorporateCostCenterID integer, CorporateCostCenterName varchar, Floor numeric(19,4),
+  ClientID integer, BillingItemID integer, Name text, Description text, CalcType integer, FixedAmount numeric(19,4),
+  AmountPer numeric(19,4), ItemCount numeric(19,4), GLAccountID integer, CostCenterID integer, StartDate timestamp, EndDate timestamp,
+  ApPostingCodeId integer)
+LANGUAGE sql STABLE AS $$
+  SELECT d.ImportClientDefaultId, d.BillingTypeID, d.PostingCodeID, t.BillingTypeName, p.PostingCode, d.TAcctID, ta.TAcctName,
+    d.CostCenterID, cc.CostCenterName, d.Floor, x.ClientID, x.BillingItemID, i.Name, i.Description, i.CalcType, i.FixedAmount,
+    i.AmountPer, i.ItemCount, i.GLAccountID, i.CostCenterID, i.StartDate, i.EndDate, i.ApPostingCodeId
+  FROM MCBImportClientDefaults d
+  LEFT JOIN MCBBillingTypes t ON t.BillingTypeID = d.BillingTypeID
+  LEFT JOIN PostingCodes p ON p.PostingCodeID = d.PostingCodeID
+  LEFT JOIN TransactionAccounts ta ON ta.TAcctID = d.TAcctID
+  LEFT JOIN CostCenters cc ON cc.CostCenterID = d.CostCenterID
+  LEFT JOIN MCBImportClientDefaultDetails x ON x.ImportClientDefaultId = d.ImportClientDefaultId
+  LEFT JOIN MCBBillingItems i ON i.BillingItemID = x.BillingItemID AND NOT i.IsDeleted
+  WHERE d.ImportDefinitionID = $1
+  ORDER BY d.ImportClientDefaultId, x.ClientID
+$$;
+
+-- McbMasterClientDefaults.Save: inserts (ID 0) or updates the import definition's billing defaults; the id
+-- comes back in NewID.
+CREATE OR REPLACE FUNCTION MCB_SaveImportClientDefaults(ImportClientDefaultId integer, ImportDefinitionID integer, BillingTypeID integer,
+  PostingCodeID integer, CostCenterID integer, Floor integer, TAcctID integer, UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce($1, 0) > 0 THEN
+    UPDATE MCBImportClientDefaults d SET ImportDefinitionID = $2, BillingTypeID = coalesce($3, 0), PostingCodeID = coalesce($4, 0),
+      CostCenterID = coalesce($5, 0), Floor = coalesce($6, 0), TAcctID = coalesce($7, 0), ModifiedBy = $8, LastModified = LOCALTIMESTAMP
+    WHERE d.ImportClientDefaultId = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO MCBImportClientDefaults (ImportDefinitionID, BillingTypeID, PostingCodeID, CostCenterID, Floor, TAcctID, CreatedBy)
+    VALUES ($2, coalesce($3, 0), coalesce($4, 0), coalesce($5, 0), coalesce($6, 0), coalesce($7, 0), $8)
+    RETURNING MCBImportClientDefaults.ImportClientDefaultId INTO NewID;
+  END IF;
+END $$;
+
+-- McbClientDefaultDetails.Save: sets the billing item a client uses under the import defaults.
+CREATE OR REPLACE FUNCTION MCB_SaveImportClientDefaultDetails(ImportClientDefaultId integer, ClientID integer, BillingItemID integer)
+RETURNS void LANGUAGE sql AS $$
+  INSERT INTO MCBImportClientDefaultDetails (ImportClientDefaultId, ClientID, BillingItemID) VALUES ($1, coalesce($2, 0), coalesce($3, 0))
+  ON CONFLICT (ImportClientDefaultId, ClientID) DO UPDATE SET BillingItemID = EXCLUDED.BillingItemID
+$$;

@@ -211,3 +211,23 @@ CREATE TABLE IF NOT EXISTS MCBChargeHistory (
   CancellationReason text, ChargedBy integer,
   UserID integer, DateCreated timestamp DEFAULT LOCALTIMESTAMP
 );
+
+-- Billing import defaults (McbMasterClientDefaults): per import definition, the billing type, corporate
+-- posting code, transaction account, cost center and floor; and per client the billing item to use.
+CREATE TABLE IF NOT EXISTS MCBImportClientDefaults (
+  ImportClientDefaultId serial PRIMARY KEY,
+  ImportDefinitionID integer NOT NULL DEFAULT 0,
+  BillingTypeID integer NOT NULL DEFAULT 0,
+  PostingCodeID integer NOT NULL DEFAULT 0,
+  CostCenterID integer NOT NULL DEFAULT 0,
+  Floor numeric(19,4) NOT NULL DEFAULT 0,
+  TAcctID integer NOT NULL DEFAULT 0,
+  CreatedBy integer, DateCreated timestamp DEFAULT LOCALTIMESTAMP, LastModified timestamp, ModifiedBy integer
+);
+
+CREATE TABLE IF NOT EXISTS MCBImportClientDefaultDetails (
+  ImportClientDefaultId integer NOT NULL,
+  ClientID integer NOT NULL,
+  BillingItemID integer NOT NULL DEFAULT 0,
+  PRIMARY KEY (ImportClientDefaultId, ClientID)
+);
