@@ -898,3 +898,27 @@ RETURNS void LANGUAGE sql AS $$
   INSERT INTO MCBImportClientDefaultDetails (ImportClientDefaultId, ClientID, BillingItemID) VALUES ($1, coalesce($2, 0), coalesce($3, 0))
   ON CONFLICT (ImportClientDefaultId, ClientID) DO UPDATE SET BillingItemID = EXCLUDED.BillingItemID
 $$;
+
+-- ExpenseGlValidator (table input @ClientIDs, handed over as an array of its IDs): each client's live
+-- expense accounts.
+CREATE OR REPLACE FUNCTION MCB_LoadExpenseGLByClients(ClientIDs integer[])
+RETURNS TABLE (ClientID integer, AccountID integer, AccountNumber varchar, AccountName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.ClientID, a.AccountID, a.AccountNumber, a.AccountName
+  FROM Accounts a JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID AND t.AccountType = 'Expense'
+  WHERE a.ClientID = ANY ($1) AND NOT coalesce(a.IsDeleted, false) AND NOT coalesce(a.Inactive, false)
+  ORDER BY a.ClientID, a.AccountNumber
+$$;
+
+-- frmMCBPendingCharges (table input @ChargesIds, handed over as an array of its IDs): sets the charges'
+-- status (a cancellation keeps its reason) and writes a history row for each.
+CREATE OR REPLACE FUNCTION MCB_UpdateChargesStatus(ChargesIds integer[], UserId integer, Status integer, CancellationReason text)
+RETURNS void LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE MCBCharges c SET Status = $3, ModifiedBy = $2, LastModified = LOCALTIMESTAMP,
+    CancellationReason = CASE WHEN $3 = 3 THEN nullif($4, '') ELSE c.CancellationReason END
+  WHERE c.ChargeId = ANY ($1);
+  INSERT INTO MCBChargeHistory (ChargeId, ClientId, BillingItemID, Status, Details, Amount, AmountPer, Quantity, Floor, CancellationReason, ChargedBy, UserID)
+  SELECT c.ChargeId, c.ClientId, c.BillingItemID, c.Status, c.Details, c.Amount, c.AmountPer, c.Quantity, c.Floor, c.CancellationReason, c.ChargedBy, $2
+  FROM MCBCharges c WHERE c.ChargeId = ANY ($1);
+END $$;
