@@ -922,3 +922,26 @@ BEGIN
   SELECT c.ChargeId, c.ClientId, c.BillingItemID, c.Status, c.Details, c.Amount, c.AmountPer, c.Quantity, c.Floor, c.CancellationReason, c.ChargedBy, $2
   FROM MCBCharges c WHERE c.ChargeId = ANY ($1);
 END $$;
+
+-- frmMCBRunBilling, FrmMCBAREntry: links an AR transaction to the invoice line item it bills (and the billing record).
+CREATE OR REPLACE FUNCTION MCB_SaveARTLineItemLink(ARTransactionID integer, LineItemID integer, InvoiceID integer, BillingRecordID integer)
+RETURNS void LANGUAGE sql AS $$
+  INSERT INTO MCBARTLineItemLinks (ARTransactionID, LineItemID, InvoiceID, BillingRecordID) VALUES ($1, $2, $3, coalesce($4, 0))
+$$;
+
+-- frmMCBRunBilling: the vendor set up as the corporate accounting payee (the vendor of the billing invoices).
+CREATE OR REPLACE FUNCTION MCB_LoadCorpAcctVendor()
+RETURNS SETOF Vendors LANGUAGE sql STABLE AS $$
+  SELECT * FROM Vendors v WHERE v.CorporateAccountingPayee AND NOT coalesce(v.IsDeleted, false) ORDER BY v.VendorID LIMIT 1
+$$;
+
+-- frmMCBRunBilling: the billing records to pick for a run (unticked), with their frequency's name.
+CREATE OR REPLACE FUNCTION MCB_LoadClientBillingRecords()
+RETURNS TABLE (Selected boolean, BillingRecordID integer, BillingRecord text, Frecuency text, BillingTypeID integer, PostingCodeID integer,
+  TAcctID integer, CostCenterID integer, PostingDay integer)
+LANGUAGE sql STABLE AS $$
+  SELECT false, r.BillingRecordID, r.Name,
+    CASE r.Frequency WHEN 0 THEN 'Monthly' WHEN 1 THEN 'Quarterly' WHEN 2 THEN 'Semi-Annually' WHEN 3 THEN 'Annually' WHEN 4 THEN 'Daily' WHEN 5 THEN 'Triannually' END,
+    r.BillingTypeID, r.PostingCodeID, r.TAcctID, r.CostCenterID, r.PostingDay
+  FROM MCBBillingRecords r WHERE NOT r.IsDeleted ORDER BY r.Name
+$$;

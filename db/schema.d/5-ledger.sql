@@ -231,3 +231,14 @@ CREATE TABLE IF NOT EXISTS MCBImportClientDefaultDetails (
   BillingItemID integer NOT NULL DEFAULT 0,
   PRIMARY KEY (ImportClientDefaultId, ClientID)
 );
+
+-- Links of a billing run's AR transactions to the invoice line items they bill (MCB_SaveARTLineItemLink).
+CREATE TABLE IF NOT EXISTS MCBARTLineItemLinks (
+  LinkID serial PRIMARY KEY,
+  ARTransactionID integer NOT NULL,
+  LineItemID integer NOT NULL,
+  InvoiceID integer NOT NULL,
+  BillingRecordID integer NOT NULL DEFAULT 0,
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
