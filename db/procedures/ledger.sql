@@ -945,3 +945,38 @@ LANGUAGE sql STABLE AS $$
     r.BillingTypeID, r.PostingCodeID, r.TAcctID, r.CostCenterID, r.PostingDay
   FROM MCBBillingRecords r WHERE NOT r.IsDeleted ORDER BY r.Name
 $$;
+
+-- frmMCBRunBilling (BillRun.Save): records that a client was billed under a billing record.
+CREATE OR REPLACE FUNCTION MCB_SaveBillRun(BillingRecordID integer, ClientID integer, PostDate timestamp, RunDate timestamp)
+RETURNS void LANGUAGE sql AS $$
+  INSERT INTO MCBBillRuns (BillingRecordID, ClientID, PostDate, RunDate) VALUES (coalesce($1, 0), coalesce($2, 0), $3, $4)
+$$;
+
+-- frmMCBRunBilling: what a run can bill: each live billing item of each active association (the corporate
+-- client, MainModule 5, left out) under each billing record of the item's billing type, with the corporate
+-- client (MCBClientID) and its AR basis, the record's posting code, transaction account and cost center
+-- (CorporateCostCenterID), the item's amounts, expense account and cost center, the corporate payee vendor
+-- (PayeeID, PayeeName), the client's AP account and basis, the bank account of its last payment, and the
+-- last posting date of the record for the client.
+CREATE OR REPLACE FUNCTION MCB_LoadBillingRecordsForPosting()
+RETURNS TABLE (MCBClientID integer, ClientID integer, ClientName varchar, ClientCode varchar, ARBasis integer, BillingRecordID integer,
+  BillingItemID integer, BillingType text, Description text, CalcType integer, Amount numeric(19,4), AmountPer numeric(19,4),
+  Quantity numeric(19,4), Floor numeric(19,4), TotalAmount numeric(19,4), GLAccountID integer, CostCenterID integer,
+  CorporateCostCenterID integer, PostingCodeID integer, TAcctID integer, PayeeID integer, PayeeName varchar, APGLAccountID integer,
+  APBasis integer, LastPaymentGLAccountID integer, LastPostedDate timestamp)
+LANGUAGE sql STABLE AS $$
+  WITH corp AS (SELECT c.ClientID, c.ARBasis FROM Clients c WHERE c.MainModule = 5 AND NOT c.IsDeleted ORDER BY c.ClientID LIMIT 1),
+       payee AS (SELECT v.VendorID, v.CompanyName FROM Vendors v WHERE v.CorporateAccountingPayee AND NOT coalesce(v.IsDeleted, false) ORDER BY v.VendorID LIMIT 1)
+  SELECT coalesce((SELECT corp.ClientID FROM corp), 0), c.ClientID, c.ClientName, c.ClientCode, coalesce((SELECT corp.ARBasis FROM corp), 0),
+    r.BillingRecordID, i.BillingItemID, i.Name, i.Description, i.CalcType, i.FixedAmount, i.AmountPer, i.ItemCount, i.Floor,
+    i.FixedAmount + i.AmountPer * greatest(i.ItemCount - i.Floor, 0), i.GLAccountID, i.CostCenterID, r.CostCenterID, r.PostingCodeID, r.TAcctID,
+    coalesce((SELECT payee.VendorID FROM payee), 0), (SELECT payee.CompanyName FROM payee), coalesce(c.APGLAccountID, 0), coalesce(c.APBasis, 0),
+    coalesce((SELECT p.PaymentGLAccountID FROM Payments p WHERE p.ClientID = c.ClientID AND coalesce(p.PaymentGLAccountID, 0) <> 0
+              ORDER BY p.PaymentDate DESC NULLS LAST, p.PaymentID DESC LIMIT 1), 0),
+    (SELECT max(b.PostDate) FROM MCBBillRuns b WHERE b.BillingRecordID = r.BillingRecordID AND b.ClientID = c.ClientID)
+  FROM MCBBillingItems i
+  JOIN Clients c ON c.ClientID = i.ClientID AND NOT c.IsDeleted AND NOT c.InActive AND c.MainModule <> 5
+  JOIN MCBBillingRecords r ON r.BillingTypeID = i.BillingTypeID AND NOT r.IsDeleted
+  WHERE NOT i.IsDeleted AND (i.StartDate IS NULL OR i.StartDate <= LOCALTIMESTAMP) AND (i.EndDate IS NULL OR i.EndDate >= date_trunc('day', LOCALTIMESTAMP))
+  ORDER BY c.ClientName, r.Name, i.Name
+$$;

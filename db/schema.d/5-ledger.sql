@@ -242,3 +242,12 @@ CREATE TABLE IF NOT EXISTS MCBARTLineItemLinks (
   DateCreated timestamp DEFAULT LOCALTIMESTAMP,
   IsDeleted boolean NOT NULL DEFAULT false
 );
+
+-- One row per client and billing record billed by a run (MCB_SaveBillRun): its posting date and run time.
+CREATE TABLE IF NOT EXISTS MCBBillRuns (
+  BillRunID serial PRIMARY KEY,
+  BillingRecordID integer NOT NULL DEFAULT 0,
+  ClientID integer NOT NULL DEFAULT 0,
+  PostDate timestamp,
+  RunDate timestamp
+);
