@@ -980,3 +980,14 @@ LANGUAGE sql STABLE AS $$
   WHERE NOT i.IsDeleted AND (i.StartDate IS NULL OR i.StartDate <= LOCALTIMESTAMP) AND (i.EndDate IS NULL OR i.EndDate >= date_trunc('day', LOCALTIMESTAMP))
   ORDER BY c.ClientName, r.Name, i.Name
 $$;
+
+-- frmMCBRunBilling: each client's invoice workflow steps (the billing invoices are created at its level).
+CREATE OR REPLACE FUNCTION MCB_LoadClientWorkflows()
+RETURNS TABLE (ClientID integer, Received boolean, Validated boolean, OnHold boolean, PostedToGL boolean, APApproved boolean, MgrApproved boolean,
+  BoardApproved boolean, ReadyToPay boolean, AutoCheck boolean, APApprovedNum integer, MgrApprovedNum integer, BoardApprovedNum integer)
+LANGUAGE sql STABLE AS $$
+  SELECT w.ClientID, coalesce(w.Received, false), coalesce(w.Validated, false), coalesce(w.OnHold, false), coalesce(w.PostedToGL, false),
+    coalesce(w.APApproved, false), coalesce(w.MgrApproved, false), coalesce(w.BoardApproved, false), coalesce(w.ReadyToPay, false),
+    coalesce(w.AutoCheck, false), coalesce(w.APApprovedNum, 0), coalesce(w.MgrApprovedNum, 0), coalesce(w.BoardApprovedNum, 0)
+  FROM PaymentWorkflowDefinitions w ORDER BY w.ClientID, w.WorkflowID
+$$;
