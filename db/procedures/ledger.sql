@@ -991,3 +991,24 @@ LANGUAGE sql STABLE AS $$
     coalesce(w.AutoCheck, false), coalesce(w.APApprovedNum, 0), coalesce(w.MgrApprovedNum, 0), coalesce(w.BoardApprovedNum, 0)
   FROM PaymentWorkflowDefinitions w ORDER BY w.ClientID, w.WorkflowID
 $$;
+
+-- frmMCBPropagateBillingMatrixTemplate: copies a template billing item into a client's billing matrix with the
+-- client's values: updates the client's item made from that template, or adds one.
+CREATE OR REPLACE FUNCTION MCB_PropagateBillingItemTemplate(ClientID bigint, BillingItemID bigint, UserID integer, GLAccountID bigint,
+  Amount numeric, AmountPer numeric, Quantity numeric, Floor numeric, Description text, BillingTypeID integer, CalcType integer,
+  BillingItemName text, CostCenterID bigint, PostingCodeId integer, StartDate timestamp, EndDate timestamp)
+RETURNS void LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE MCBBillingItems i SET Name = $12, Description = $9, BillingTypeID = coalesce($10, 0), CalcType = coalesce($11, 0),
+    FixedAmount = coalesce($5, 0), AmountPer = coalesce($6, 0), ItemCount = coalesce($7, 0), Floor = coalesce($8, 0),
+    GLAccountID = coalesce($4, 0), CostCenterID = coalesce($13, 0), ApPostingCodeId = coalesce($14, 0),
+    StartDate = CASE WHEN $15 > '1900-01-01' THEN $15 END, EndDate = CASE WHEN $16 > '1900-01-01' THEN $16 END,
+    ModifiedBy = $3, LastModified = LOCALTIMESTAMP
+  WHERE i.ClientID = $1 AND i.TemplateBillingItemID = $2 AND NOT i.IsDeleted;
+  IF NOT FOUND THEN
+    INSERT INTO MCBBillingItems (Name, Description, BillingTypeID, ClientID, CalcType, FixedAmount, AmountPer, ItemCount, Floor, GLAccountID,
+      CostCenterID, ApPostingCodeId, StartDate, EndDate, TemplateBillingItemID, CreatedBy)
+    VALUES ($12, $9, coalesce($10, 0), $1, coalesce($11, 0), coalesce($5, 0), coalesce($6, 0), coalesce($7, 0), coalesce($8, 0), coalesce($4, 0),
+      coalesce($13, 0), coalesce($14, 0), CASE WHEN $15 > '1900-01-01' THEN $15 END, CASE WHEN $16 > '1900-01-01' THEN $16 END, $2, $3);
+  END IF;
+END $$;

@@ -167,6 +167,7 @@ CREATE TABLE IF NOT EXISTS MCBBillingItems (
   CostCenterID integer NOT NULL DEFAULT 0,
   StartDate timestamp, EndDate timestamp,
   ApPostingCodeId integer NOT NULL DEFAULT 0,
+  TemplateBillingItemID integer NOT NULL DEFAULT 0,
   CreatedBy integer, DateCreated timestamp DEFAULT LOCALTIMESTAMP, LastModified timestamp, ModifiedBy integer,
   IsDeleted boolean NOT NULL DEFAULT false
 );
