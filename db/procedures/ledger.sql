@@ -1012,3 +1012,30 @@ BEGIN
       coalesce($13, 0), coalesce($14, 0), CASE WHEN $15 > '1900-01-01' THEN $15 END, CASE WHEN $16 > '1900-01-01' THEN $16 END, $2, $3);
   END IF;
 END $$;
+
+-- ReportDataGen.GetInvoiceCounts: per client, the number and total of its live invoices dated in the range.
+CREATE OR REPLACE FUNCTION MCB_InvoiceReport(StartDate timestamp, EndDate timestamp)
+RETURNS TABLE (ClientID integer, ClientName varchar, InvoiceCount integer, InvoiceAmount numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName, count(i.InvoiceID)::integer, coalesce(sum(i.Amount), 0)
+  FROM Clients c JOIN Invoices i ON i.ClientID = c.ClientID AND NOT coalesce(i.IsDeleted, false) AND NOT coalesce(i.Voided, false)
+    AND i.InvoiceDate >= date_trunc('day', $1) AND i.InvoiceDate < date_trunc('day', $2) + interval '1 day'
+  WHERE NOT c.IsDeleted
+  GROUP BY c.ClientID, c.ClientName ORDER BY c.ClientName
+$$;
+
+-- ReportDataGen.GetMgmtFeeCounts: per client, the management fees billed to it (invoice lines of billing runs
+-- under billing records of a management-fee billing type) on invoices dated in the range.
+CREATE OR REPLACE FUNCTION MCB_RPT_LoadMgmtFeeData(StartDate timestamp, EndDate timestamp)
+RETURNS TABLE (ClientID integer, ClientName varchar, AmountCharged numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName, sum(li.Amount)
+  FROM MCBARTLineItemLinks l
+  JOIN InvoiceLineItems li ON li.LineItemID = l.LineItemID
+  JOIN Invoices i ON i.InvoiceID = l.InvoiceID AND NOT coalesce(i.IsDeleted, false) AND NOT coalesce(i.Voided, false)
+  JOIN Clients c ON c.ClientID = i.ClientID
+  JOIN MCBBillingRecords r ON r.BillingRecordID = l.BillingRecordID
+  JOIN MCBBillingTypes t ON t.BillingTypeID = r.BillingTypeID AND t.BillingTypeType = 0
+  WHERE NOT l.IsDeleted AND i.InvoiceDate >= date_trunc('day', $1) AND i.InvoiceDate < date_trunc('day', $2) + interval '1 day'
+  GROUP BY c.ClientID, c.ClientName ORDER BY c.ClientName
+$$;
