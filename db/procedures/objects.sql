@@ -2631,3 +2631,170 @@ CREATE OR REPLACE FUNCTION InsertErrorLog(p_RefType integer, p_RefID integer, p_
 LANGUAGE sql AS $$
   INSERT INTO ErrorLog (RefType, RefID, Text) VALUES ($1, $2, $3)
 $$;
+
+-- ===== Bank integration lookups (through an account's bank) =====
+
+-- "EXEC IsBankAdvancedIntegration <AccountID>" -> the integration the account's bank uses (0: none; scalar).
+CREATE OR REPLACE FUNCTION IsBankAdvancedIntegration(p_AccountID integer) RETURNS TABLE (UseAdvancedIntegration integer)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce((SELECT b.UseAdvancedIntegration FROM Accounts a JOIN Banks b ON b.BankID = a.BankID WHERE a.AccountID = $1), 0)
+$$;
+
+-- "EXEC IsBankELMENIA <AccountID>" -> true when the account's bank holds a lockbox company ID (scalar).
+CREATE OR REPLACE FUNCTION IsBankELMENIA(p_AccountID integer) RETURNS TABLE (IsELMENIA boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce((SELECT coalesce(b.ELMENIAMgmtCoID, '') <> '' FROM Accounts a JOIN Banks b ON b.BankID = a.BankID WHERE a.AccountID = $1), false)
+$$;
+
+-- "EXEC IsBankQUAVENO <AccountID>, <CheckForNoPositivePay>" -> true when the account's bank holds a positive
+-- pay company ID (and, when asked, does not turn positive pay off; scalar).
+CREATE OR REPLACE FUNCTION IsBankQUAVENO(p_AccountID integer, p_CheckForNoPositivePay integer) RETURNS TABLE (IsQUAVENO boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce((SELECT coalesce(b.PPBIBEBCompanyID, '') <> '' AND NOT ($2 <> 0 AND b.NoPositivePay)
+                   FROM Accounts a JOIN Banks b ON b.BankID = a.BankID WHERE a.AccountID = $1), false)
+$$;
+
+-- "EXEC IsBankIntegrationPartner <AccountID>" -> true when the account's bank has an integration partner (scalar).
+CREATE OR REPLACE FUNCTION IsBankIntegrationPartner(p_AccountID integer) RETURNS TABLE (IsPartner boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce((SELECT b.IntegrationPartnerID > 0 FROM Accounts a JOIN Banks b ON b.BankID = a.BankID WHERE a.AccountID = $1), false)
+$$;
+
+-- "EXEC GetAABAPIInfo <RefType>, <RefID>" -> the lockbox keys (ELMENIAMgmtCoAuthKey, MgmtCoID) of the bank
+-- (RefID a bank) or of an account's bank.
+CREATE OR REPLACE FUNCTION GetAABAPIInfo(p_RefType integer, p_RefID integer) RETURNS TABLE (ELMENIAMgmtCoAuthKey varchar, MgmtCoID varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT b.ELMENIAMgmtCoAuthKey::varchar, coalesce(b.ELMENIAMgmtCoID, b.MgmtCoID)::varchar FROM Banks b
+  WHERE b.BankID = coalesce((SELECT a.BankID FROM Accounts a WHERE a.AccountID = $2 AND $1 <> 0), $2)
+$$;
+
+-- "EXEC GetPPBIAPIInfo <RefType>, <RefID>" -> the positive pay keys (PPBIBEBCompanyID, PPBIAPICode, PPBIPWD) of the
+-- bank (RefID a bank) or of an account's bank.
+CREATE OR REPLACE FUNCTION GetPPBIAPIInfo(p_RefType integer, p_RefID integer) RETURNS TABLE (PPBIBEBCompanyID varchar, PPBIAPICode varchar, PPBIPWD varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT b.PPBIBEBCompanyID::varchar, b.PPBIAPICode::varchar, b.PPBIPWD::varchar FROM Banks b
+  WHERE b.BankID = coalesce((SELECT a.BankID FROM Accounts a WHERE a.AccountID = $2 AND $1 <> 0), $2)
+$$;
+
+-- "EXEC GetQUAVENOBankInfo <AccountID>" -> RoutingNumber, BankAccountNumber of the account.
+CREATE OR REPLACE FUNCTION GetQUAVENOBankInfo(p_AccountID integer) RETURNS TABLE (RoutingNumber varchar, BankAccountNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT b.RoutingNumber::varchar, a.BankAccountNumber::varchar FROM Accounts a JOIN Banks b ON b.BankID = a.BankID WHERE a.AccountID = $1
+$$;
+
+-- "EXEC GetELMENIABankInfo <AccountID>" -> BankAccountNumber, RoutingNumber of the account.
+CREATE OR REPLACE FUNCTION GetELMENIABankInfo(p_AccountID integer) RETURNS TABLE (BankAccountNumber varchar, RoutingNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.BankAccountNumber::varchar, b.RoutingNumber::varchar FROM Accounts a JOIN Banks b ON b.BankID = a.BankID WHERE a.AccountID = $1
+$$;
+
+-- The lockbox files: "EXEC GetAutoLockboxSource <ARTransactionID>" -> the integration of the bank the
+-- payment's debit account is kept at (scalar).
+CREATE OR REPLACE FUNCTION GetAutoLockboxSource(p_ARTransactionID integer) RETURNS TABLE (UseAdvancedIntegration integer)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce((SELECT b.UseAdvancedIntegration FROM ARTransactions t JOIN Accounts a ON a.AccountID = t.DebitAccountID JOIN Banks b ON b.BankID = a.BankID
+                   WHERE t.ARTransactionID = $1), 0)
+$$;
+
+-- "GetBankIdForArDebitTransaction" (@in_ArTransactionID) -> the bank of the payment's debit account (scalar).
+CREATE OR REPLACE FUNCTION GetBankIdForArDebitTransaction(p_ARTransactionID integer) RETURNS TABLE (BankID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT a.BankID FROM ARTransactions t JOIN Accounts a ON a.AccountID = t.DebitAccountID WHERE t.ARTransactionID = $1
+$$;
+
+-- The bank account requests (CommonFunctions): "SaveBankAccountRequest2" (@in_AccountID, @in_SubmitDate,
+-- @in_AccountNumber, @in_Status, @in_UserID, @io_RequestID in and out).
+CREATE OR REPLACE FUNCTION SaveBankAccountRequest2(p_AccountID integer, p_SubmitDate timestamp, p_AccountNumber varchar, p_Status integer,
+  p_UserID integer, p_RequestID integer, OUT io_RequestID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_RequestID, 0) > 0 THEN
+    UPDATE BankAccountRequests SET AccountID = p_AccountID, SubmittedDate = p_SubmitDate, AccountNumber = p_AccountNumber, Status = p_Status WHERE RequestID = p_RequestID;
+    io_RequestID := p_RequestID;
+  ELSE
+    INSERT INTO BankAccountRequests (AccountID, SubmittedDate, AccountNumber, Status, UserID) VALUES (p_AccountID, p_SubmitDate, p_AccountNumber, p_Status, p_UserID)
+    RETURNING RequestID INTO io_RequestID;
+  END IF;
+  UPDATE Accounts SET BankAccountRequestID = io_RequestID WHERE AccountID = p_AccountID;
+END $$;
+
+-- "GetBankAccountRequest" (@in_RequestID).
+CREATE OR REPLACE FUNCTION GetBankAccountRequest(p_RequestID integer) RETURNS SETOF BankAccountRequests
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM BankAccountRequests r WHERE r.RequestID = $1
+$$;
+
+-- "GetPendingBankAccountRequests" -> the requests not yet answered (Status 0).
+CREATE OR REPLACE FUNCTION GetPendingBankAccountRequests() RETURNS SETOF BankAccountRequests
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM BankAccountRequests r WHERE r.Status = 0 ORDER BY r.SubmittedDate, r.RequestID
+$$;
+
+-- The transaction forms: "EXEC GetTransactionConfirmationToken" -> a new token for a transaction about to be written (scalar).
+CREATE OR REPLACE FUNCTION GetTransactionConfirmationToken() RETURNS TABLE (TokenID integer)
+LANGUAGE sql AS $$
+  INSERT INTO TransactionConfirmationTokens (Success) VALUES (false) RETURNING TokenID
+$$;
+
+-- "EXEC GetTransactionConfirmationTokenFromID <TokenID>" -> 1 when the token's transaction was written (scalar).
+CREATE OR REPLACE FUNCTION GetTransactionConfirmationTokenFromID(p_TokenID integer) RETURNS TABLE (Confirmed integer)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce((SELECT CASE WHEN t.Success THEN 1 ELSE 0 END FROM TransactionConfirmationTokens t WHERE t.TokenID = $1), 0)
+$$;
+
+-- GL, frmBankTransfer, frmMultiJEs: "EXEC FinalizeTransactionConfirmation <TokenID>" marks the token's transaction written.
+CREATE OR REPLACE FUNCTION FinalizeTransactionConfirmation(p_TokenID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE TransactionConfirmationTokens SET Success = true, ConfirmedDate = LOCALTIMESTAMP WHERE TokenID = $1
+$$;
+
+-- Transaction accounts: "GetSystemTAccts" -> TAcctID, SystemTAcctID of the accounts the system keys.
+CREATE OR REPLACE FUNCTION GetSystemTAccts() RETURNS TABLE (TAcctID integer, SystemTAcctID varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT t.TAcctID, t.SystemTAcctID::varchar FROM TransactionAccounts t WHERE coalesce(t.SystemTAcctID, '') <> '' AND NOT t.IsDeleted ORDER BY t.TAcctID
+$$;
+
+-- Template.LoadStats: "EXEC GetTemplateStats <TemplateID>" -> LastDate, Count of the letters printed from it.
+CREATE OR REPLACE FUNCTION GetTemplateStats(p_TemplateID integer) RETURNS TABLE (LastDate timestamp, Count integer)
+LANGUAGE sql STABLE AS $$
+  SELECT max(p.DatePrinted), count(*)::integer FROM PrintedDocuments p WHERE p.TemplateID = $1 AND NOT p.IsDeleted
+$$;
+
+-- Billing: "GetTotalSQFootage" (@ClientID, @BillingRecordID) -> the billable square feet of the client's homes (scalar).
+CREATE OR REPLACE FUNCTION GetTotalSQFootage(p_ClientID integer, p_BillingRecordID integer) RETURNS TABLE (TotalSQFT integer)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(sum(u.BillableSQFT), 0)::integer FROM Units u WHERE u.ClientID = $1 AND NOT u.IsDeleted AND NOT u.InActive
+$$;
+
+-- ACHPaymentPlan: "EXEC GetOneTimeACHPaymentStatus <ACHPaymentPlanID>" -> the one-time plan's draft status (scalar).
+CREATE OR REPLACE FUNCTION GetOneTimeACHPaymentStatus(p_PlanID integer) RETURNS TABLE (OneTimeStatus integer)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce((SELECT p.OneTimeStatus FROM ACHPaymentPlans p WHERE p.ACHPaymentPlanID = $1), 0)
+$$;
+
+-- ARTransaction.Post (refund): "GetPaymentCostCenterForRefund" (@ARTransPaymentID) -> the payment's cost center (scalar).
+CREATE OR REPLACE FUNCTION GetPaymentCostCenterForRefund(p_ARTransPaymentID integer) RETURNS TABLE (CostCenterID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce((SELECT a.CCID FROM ARTransactions a WHERE a.ARTransactionID = $1), 0)
+$$;
+
+-- Violation letters: "EXEC GetUnitAccountViolationLetterHold <UnitAccountID>" -> 1 when the account's
+-- violation letters are held (scalar).
+CREATE OR REPLACE FUNCTION GetUnitAccountViolationLetterHold(p_UnitAccountID integer) RETURNS TABLE (LetterHold integer)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce((SELECT CASE WHEN ua.ViolationLetterHold THEN 1 ELSE 0 END FROM UnitAccounts ua WHERE ua.UnitAccountID = $1), 0)
+$$;
+
+-- Violation.MassAdvance: "GetMassViolationAdvancementProperties" (@ViolationID) -> the client's compliance
+-- posting code with its cost centers and transaction account (ClientCCID, GroupCCID, ClientTAID).
+CREATE OR REPLACE FUNCTION GetMassViolationAdvancementProperties(p_ViolationID integer) RETURNS TABLE (PostingCodeID integer, PostingCode varchar,
+  LineItemDescription varchar, DescriptionOfUse text, ACHFlag boolean, DebitGLAcctID integer, CreditGLAcctID integer, Type integer,
+  CostCenterID integer, ClientID integer, Precedence integer, LockBoxFlag boolean, LockboxCode varchar, AutoApplyFlag boolean,
+  ClientCCID integer, GroupCCID integer, ClientTAID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT pc.PostingCodeID, pc.PostingCode::varchar, pc.LineItemDescription::varchar, pc.DescriptionOfUse::text, pc.ACHFlag, pc.DebitGLAcctID, pc.CreditGLAcctID,
+         pc.Type, pc.CostCenterID, pc.ClientID, pc.Precedence, pc.LockBoxFlag, pc.LockboxCode::varchar, pc.AutoApplyFlag,
+         c.ComplianceCostCenterID, 0, c.ComplianceTransactionAccountID
+  FROM Violations v JOIN Clients c ON c.ClientID = v.ClientID JOIN PostingCodes pc ON pc.PostingCodeID = c.CompliancePostingCodeID
+  WHERE v.ViolationID = $1
+$$;

@@ -897,3 +897,16 @@ ALTER TABLE ErrorLog ADD COLUMN IF NOT EXISTS RefType integer;
 ALTER TABLE ErrorLog ADD COLUMN IF NOT EXISTS RefID integer;
 ALTER TABLE ErrorLog ADD COLUMN IF NOT EXISTS Text text;
 ALTER TABLE ErrorLog ADD COLUMN IF NOT EXISTS LogDate timestamp NOT NULL DEFAULT LOCALTIMESTAMP;
+
+-- Requests for a bank account's number (SaveBankAccountRequest2, GetBankAccountRequest).
+CREATE TABLE IF NOT EXISTS BankAccountRequests (RequestID serial PRIMARY KEY);
+ALTER TABLE BankAccountRequests ADD COLUMN IF NOT EXISTS AccountID integer;
+ALTER TABLE BankAccountRequests ADD COLUMN IF NOT EXISTS SubmittedDate timestamp;
+ALTER TABLE BankAccountRequests ADD COLUMN IF NOT EXISTS AccountNumber varchar(50);
+ALTER TABLE BankAccountRequests ADD COLUMN IF NOT EXISTS Status integer NOT NULL DEFAULT 0;
+ALTER TABLE BankAccountRequests ADD COLUMN IF NOT EXISTS UserID integer;
+
+-- Tokens that confirm a transaction was written whole (GetTransactionConfirmationToken, FinalizeTransactionConfirmation).
+CREATE TABLE IF NOT EXISTS TransactionConfirmationTokens (TokenID serial PRIMARY KEY);
+ALTER TABLE TransactionConfirmationTokens ADD COLUMN IF NOT EXISTS Success boolean NOT NULL DEFAULT false;
+ALTER TABLE TransactionConfirmationTokens ADD COLUMN IF NOT EXISTS ConfirmedDate timestamp;
