@@ -2798,3 +2798,126 @@ LANGUAGE sql STABLE AS $$
   FROM Violations v JOIN Clients c ON c.ClientID = v.ClientID JOIN PostingCodes pc ON pc.PostingCodeID = c.CompliancePostingCodeID
   WHERE v.ViolationID = $1
 $$;
+
+-- Vehicle.Save: "SaveVehicle" (@NewID out) adds or changes a vehicle of an account.
+CREATE OR REPLACE FUNCTION SaveVehicle(p_VehicleID integer, p_UnitAccountID integer, p_ContactID integer, p_NameOption integer, p_FamilyMemberID integer, p_PrimaryUserName varchar, p_Make varchar, p_Model varchar, p_Year integer, p_Color varchar, p_License varchar, p_State varchar, p_ParkingSpace varchar, p_Sticker varchar, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_VehicleID, 0) > 0 THEN
+    UPDATE Vehicles SET UnitAccountID = p_UnitAccountID, ContactID = p_ContactID, NameOption = p_NameOption, FamilyMemberID = p_FamilyMemberID, PrimaryUserName = p_PrimaryUserName, Make = p_Make, Model = p_Model, Year = p_Year, Color = p_Color, License = p_License, State = p_State, ParkingSpace = p_ParkingSpace, Sticker = p_Sticker WHERE VehicleID = p_VehicleID;
+    NewID := p_VehicleID;
+  ELSE
+    INSERT INTO Vehicles (UnitAccountID, ContactID, NameOption, FamilyMemberID, PrimaryUserName, Make, Model, Year, Color, License, State, ParkingSpace, Sticker)
+    VALUES (p_UnitAccountID, p_ContactID, p_NameOption, p_FamilyMemberID, p_PrimaryUserName, p_Make, p_Model, p_Year, p_Color, p_License, p_State, p_ParkingSpace, p_Sticker) RETURNING VehicleID INTO NewID;
+  END IF;
+END $$;
+
+-- ViolationAction, ProblemAction: "SaveActionPDocLink" (@RefType, @RefID, @ActionDate, @PDocID, @UserID) ties a
+-- printed letter to the action.
+CREATE OR REPLACE FUNCTION SaveActionPDocLink(p_RefType integer, p_RefID integer, p_ActionDate timestamp, p_PDocID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO ActionPDocLinks (RefType, RefID, ActionDate, PDocID) VALUES ($1, $2, $3, $4)
+$$;
+
+-- MutualPay, the AP partner: "SaveApPartnerProviderToken" (@PartnerProvider, @Token, @ExpirationDate).
+CREATE OR REPLACE FUNCTION SaveApPartnerProviderToken(p_PartnerProvider varchar, p_Token varchar, p_ExpirationDate timestamp) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM ApPartnerProviderTokens WHERE PartnerProvider = $1;
+  INSERT INTO ApPartnerProviderTokens (PartnerProvider, Token, ExpirationDate) VALUES ($1, $2, $3);
+$$;
+
+-- "GetApPartnerProviderToken" (@PartnerProvider) -> the provider's Token (ENCRYPT64 form) and its expiry.
+CREATE OR REPLACE FUNCTION GetApPartnerProviderToken(p_PartnerProvider varchar) RETURNS SETOF ApPartnerProviderTokens
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ApPartnerProviderTokens t WHERE t.PartnerProvider = $1
+$$;
+
+-- DelinquencyAction: "SaveDelinquencyActionLink" (@DelinquencyActionID, @DelinquencyID).
+CREATE OR REPLACE FUNCTION SaveDelinquencyActionLink(p_DelinquencyActionID integer, p_DelinquencyID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO LinkActionToDelinquency (DelinquencyActionID, DelinquencyID) VALUES ($1, $2) ON CONFLICT DO NOTHING
+$$;
+
+-- DelinquencyProcess: "SaveDelinquencyProcessOrder" (@DelinquencyProcessID, @ProcessOrder).
+CREATE OR REPLACE FUNCTION SaveDelinquencyProcessOrder(p_ProcessID integer, p_ProcessOrder integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE DelinquencyProcesses SET ProcessOrder = $2 WHERE ProcessID = $1
+$$;
+
+-- DelinquencyProcess: "EXEC SaveDelinquencyStageDisplayOrder <StageID>, <Order>, <UserID>".
+CREATE OR REPLACE FUNCTION SaveDelinquencyStageDisplayOrder(p_StageID integer, p_DisplayOrder integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE DelinquencyStages SET DisplayOrder = $2 WHERE StageID = $1
+$$;
+
+-- EmployeeAssignmentsToObject.Save: "EXEC SaveEmployeeAssignment <AssignmentType>, <RefType>, <RefID>, <ID>,
+-- <EmployeeID>, <UserID>" -> the assignment's ID (scalar); no employee (0) takes the assignment back.
+CREATE OR REPLACE FUNCTION SaveEmployeeAssignment(p_AssignmentType integer, p_RefType integer, p_RefID integer, p_ID integer, p_EmployeeID integer, p_UserID integer)
+RETURNS TABLE (AssignmentID integer)
+LANGUAGE plpgsql AS $$
+DECLARE v integer := coalesce(nullif(p_ID, 0), (SELECT a.AssignmentID FROM EmployeeAssignments a WHERE a.AssignmentType = p_AssignmentType AND a.RefType = p_RefType
+                                                 AND a.RefID = p_RefID AND NOT a.IsDeleted ORDER BY a.AssignmentID DESC LIMIT 1));
+BEGIN
+  IF v IS NOT NULL THEN
+    UPDATE EmployeeAssignments SET EmployeeID = coalesce(p_EmployeeID, 0), IsDeleted = coalesce(p_EmployeeID, 0) = 0 WHERE EmployeeAssignments.AssignmentID = v;
+  ELSIF coalesce(p_EmployeeID, 0) > 0 THEN
+    INSERT INTO EmployeeAssignments (AssignmentType, RefType, RefID, EmployeeID) VALUES (p_AssignmentType, p_RefType, p_RefID, p_EmployeeID) RETURNING EmployeeAssignments.AssignmentID INTO v;
+  END IF;
+  RETURN QUERY SELECT coalesce(v, 0);
+END $$;
+
+-- CaliberVersion.Save: "SaveVersion" (@VersionNumber, @VersionDate, @URL).
+CREATE OR REPLACE FUNCTION SaveVersion(p_VersionNumber varchar, p_VersionDate timestamp, p_URL varchar) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Versions SET VersionDate = $2, URL = $3 WHERE VersionNumber = $1;
+  INSERT INTO Versions (VersionNumber, VersionDate, URL) SELECT $1, $2, $3 WHERE NOT EXISTS (SELECT 1 FROM Versions v WHERE v.VersionNumber = $1);
+$$;
+
+-- Violation: "SaveViolationStatus" (@ViolationID, @Status, @UserID).
+CREATE OR REPLACE FUNCTION SaveViolationStatus(p_ViolationID integer, p_Status integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Violations SET Status = $2 WHERE ViolationID = $1
+$$;
+
+-- PassBadgeKey: "EXEC SavePassBadgeKeyType '<TypeName>'" -> the type's ID (scalar), added when new.
+CREATE OR REPLACE FUNCTION SavePassBadgeKeyType(p_TypeName varchar) RETURNS TABLE (TypeID integer)
+LANGUAGE plpgsql AS $$
+DECLARE v integer := (SELECT t.TypeID FROM PassBadgeKeyTypes t WHERE lower(t.TypeName) = lower(p_TypeName) LIMIT 1);
+BEGIN
+  IF v IS NULL THEN INSERT INTO PassBadgeKeyTypes (TypeName) VALUES (p_TypeName) RETURNING PassBadgeKeyTypes.TypeID INTO v; END IF;
+  RETURN QUERY SELECT v;
+END $$;
+
+-- MatterType: "EXEC SaveiColligoMatterType <iColligoMatterID>, '<MatterType>', <FirmID>" -> the matter type's ID (scalar).
+CREATE OR REPLACE FUNCTION SaveiColligoMatterType(p_iColligoMatterID integer, p_MatterType varchar, p_FirmID integer) RETURNS TABLE (MatterTypeID integer)
+LANGUAGE plpgsql AS $$
+DECLARE v integer := (SELECT t.MatterTypeID FROM iColligoMatterTypes t WHERE t.iColligoMatterID = p_iColligoMatterID AND t.FirmID = p_FirmID LIMIT 1);
+BEGIN
+  IF v IS NULL THEN
+    INSERT INTO iColligoMatterTypes (iColligoMatterID, MatterType, FirmID) VALUES (p_iColligoMatterID, p_MatterType, p_FirmID) RETURNING iColligoMatterTypes.MatterTypeID INTO v;
+  ELSE
+    UPDATE iColligoMatterTypes SET MatterType = p_MatterType WHERE iColligoMatterTypes.MatterTypeID = v;
+  END IF;
+  RETURN QUERY SELECT v;
+END $$;
+
+-- The firm settings: "EXEC SaveiColligoFirmStageSetting ?, ?, ?, ?, ?, ?" (ClientID, FirmID, StageID, MatterTypeID,
+-- Title, LongDescription) adds or replaces the client's setting for the stage.
+CREATE OR REPLACE FUNCTION SaveiColligoFirmStageSetting(p_ClientID integer, p_FirmID integer, p_StageID integer, p_MatterTypeID integer, p_Title text, p_LongDescription text)
+RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM iColligoFirmStageSettings WHERE ClientID = $1 AND StageID = $3;
+  INSERT INTO iColligoFirmStageSettings (ClientID, FirmID, StageID, MatterTypeID, Title, LongDescription) VALUES ($1, $2, $3, $4, $5, $6);
+$$;
+
+-- DocumentXXX, the letters: "UpdateDocumentTemplateID" (@DocumentID, @TemplateID).
+CREATE OR REPLACE FUNCTION UpdateDocumentTemplateID(p_DocumentID integer, p_TemplateID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Documents SET TemplateID = $2 WHERE DocumentID = $1
+$$;
+
+-- BankBatch.Delete: "EXEC DeleteBankBatch <ID>, <UserID>".
+CREATE OR REPLACE FUNCTION DeleteBankBatch(p_ID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM BankBatches WHERE BankBatchID = $1
+$$;

@@ -910,3 +910,19 @@ ALTER TABLE BankAccountRequests ADD COLUMN IF NOT EXISTS UserID integer;
 CREATE TABLE IF NOT EXISTS TransactionConfirmationTokens (TokenID serial PRIMARY KEY);
 ALTER TABLE TransactionConfirmationTokens ADD COLUMN IF NOT EXISTS Success boolean NOT NULL DEFAULT false;
 ALTER TABLE TransactionConfirmationTokens ADD COLUMN IF NOT EXISTS ConfirmedDate timestamp;
+
+-- Printed letters tied to violation and problem actions (SaveActionPDocLink).
+CREATE TABLE IF NOT EXISTS ActionPDocLinks (RefType integer NOT NULL, RefID integer NOT NULL, ActionDate timestamp, PDocID integer NOT NULL);
+
+-- The AP partners' tokens (SaveApPartnerProviderToken, GetApPartnerProviderToken).
+CREATE TABLE IF NOT EXISTS ApPartnerProviderTokens (PartnerProvider varchar(50) NOT NULL, Token text, ExpirationDate timestamp);
+
+-- The kinds of pass, badge and key (SavePassBadgeKeyType).
+CREATE TABLE IF NOT EXISTS PassBadgeKeyTypes (TypeID serial PRIMARY KEY, TypeName varchar(100));
+
+-- The program's versions (SaveVersion).
+CREATE TABLE IF NOT EXISTS Versions (VersionID serial PRIMARY KEY, VersionNumber varchar(20), VersionDate timestamp, URL varchar(255));
+
+-- The legal firm's matter types and the clients' stage settings (SaveiColligoMatterType, SaveiColligoFirmStageSetting).
+CREATE TABLE IF NOT EXISTS iColligoMatterTypes (MatterTypeID serial PRIMARY KEY, iColligoMatterID integer, MatterType varchar(255), FirmID integer);
+CREATE TABLE IF NOT EXISTS iColligoFirmStageSettings (ClientID integer, FirmID integer, StageID integer, MatterTypeID integer, Title text, LongDescription text);

@@ -1165,3 +1165,23 @@ ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL D
 ALTER TABLE ACHPaymentPlans ADD COLUMN IF NOT EXISTS OneTimeStatus integer NOT NULL DEFAULT 0;
 ALTER TABLE UnitAccounts ADD COLUMN IF NOT EXISTS ViolationLetterHold boolean NOT NULL DEFAULT false;
 ALTER TABLE PrintedDocuments ADD COLUMN IF NOT EXISTS DatePrinted timestamp DEFAULT LOCALTIMESTAMP;
+
+CREATE TABLE IF NOT EXISTS Vehicles (VehicleID serial PRIMARY KEY);
+ALTER TABLE Vehicles ADD COLUMN IF NOT EXISTS UnitAccountID integer;
+ALTER TABLE Vehicles ADD COLUMN IF NOT EXISTS ContactID integer;
+ALTER TABLE Vehicles ADD COLUMN IF NOT EXISTS NameOption integer;
+ALTER TABLE Vehicles ADD COLUMN IF NOT EXISTS FamilyMemberID integer;
+ALTER TABLE Vehicles ADD COLUMN IF NOT EXISTS PrimaryUserName varchar;
+ALTER TABLE Vehicles ADD COLUMN IF NOT EXISTS Make varchar;
+ALTER TABLE Vehicles ADD COLUMN IF NOT EXISTS Model varchar;
+ALTER TABLE Vehicles ADD COLUMN IF NOT EXISTS Year integer;
+ALTER TABLE Vehicles ADD COLUMN IF NOT EXISTS Color varchar;
+ALTER TABLE Vehicles ADD COLUMN IF NOT EXISTS License varchar;
+ALTER TABLE Vehicles ADD COLUMN IF NOT EXISTS State varchar;
+ALTER TABLE Vehicles ADD COLUMN IF NOT EXISTS ParkingSpace varchar;
+ALTER TABLE Vehicles ADD COLUMN IF NOT EXISTS Sticker varchar;
+ALTER TABLE Vehicles ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+CREATE TABLE IF NOT EXISTS LinkActionToDelinquency (DelinquencyActionID integer NOT NULL);
+ALTER TABLE LinkActionToDelinquency ADD COLUMN IF NOT EXISTS DelinquencyID integer;
+ALTER TABLE DelinquencyProcesses ADD COLUMN IF NOT EXISTS ProcessOrder integer NOT NULL DEFAULT 0;
+ALTER TABLE Documents ADD COLUMN IF NOT EXISTS TemplateID integer;
