@@ -78,3 +78,773 @@ CREATE OR REPLACE FUNCTION LoadMgmtCoSettings() RETURNS SETOF MgmtCoSettings
 LANGUAGE sql STABLE AS $$
   SELECT * FROM MgmtCoSettings ORDER BY MgmtCoID LIMIT 1
 $$;
+
+-- ===== The portfolio tree (frmDXMainTreeView through DataCore.Core.LoadStubs) =====
+
+-- DataCore.Divisions.LoadStubs: "EXEC LoadStub_Divisions <UserID>" -> one Division row each.
+CREATE OR REPLACE FUNCTION LoadStub_Divisions(UserID integer)
+RETURNS TABLE (DivisionID integer, Name varchar, ParentID integer, DivisionType integer, DivisionTypeText varchar, MainModule integer)
+LANGUAGE sql STABLE AS $$
+  SELECT d.DivisionID, d.Name, d.ParentID, d.DivisionType, t.DivisionType, d.MainModule
+  FROM Divisions d LEFT JOIN DivisionTypes t ON t.DivisionTypeID = d.DivisionType
+  WHERE NOT d.IsDeleted ORDER BY d.Name
+$$;
+
+-- DataCore.Clients.LoadStubs: LoadStub_Clients @UserID -> the client stub rows (Client(dr, .., True)).
+-- Active is handed over as stored: the program decides from it whether the client is active.
+CREATE OR REPLACE FUNCTION LoadStub_Clients(UserID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, ClientCode varchar, ClientType integer, ManagerID integer, ManagerName text,
+  EIN varchar, StateTaxID varchar, ParentType integer, ParentID integer, DivisionID integer, LegalName varchar,
+  OfficialAddress1 varchar, OfficialAddress2 varchar, OfficialCity varchar, OfficialState varchar, OfficialZip varchar, OfficialCountry varchar,
+  BillingAddress1 varchar, BillingAddress2 varchar, BillingCity varchar, BillingState varchar, BillingZip varchar, BillingCountry varchar,
+  APBasis integer, ARBasis integer, UnitCount bigint, CommonAreaCount bigint, Active varchar, IsTrainingClient boolean, MainModule integer)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName, c.ClientCode, c.ClientType, c.ManagerID, trim(COALESCE(e.FirstName, '') || ' ' || COALESCE(e.LastName, '')),
+    c.EIN, c.StateTaxID, c.ParentType, c.ParentID, c.DivisionID, c.LegalName,
+    c.OfficialAddress1, c.OfficialAddress2, c.OfficialCity, c.OfficialState, c.OfficialZip, c.OfficialCountry,
+    c.BillingAddress1, c.BillingAddress2, c.BillingCity, c.BillingState, c.BillingZip, c.BillingCountry,
+    c.APBasis, c.ARBasis,
+    (SELECT count(*) FROM Units u WHERE u.ClientID = c.ClientID AND NOT u.IsDeleted),
+    (SELECT count(*) FROM CommonAreas a WHERE a.ClientID = c.ClientID AND NOT a.IsDeleted),
+    c.Active, c.IsTrainingClient, c.MainModule
+  FROM Clients c LEFT JOIN Employees e ON e.EmployeeID = c.ManagerID
+  WHERE NOT c.IsDeleted ORDER BY c.ClientName
+$$;
+
+-- DataCore.Groups.LoadStubs: "EXEC LoadStub_Groups <UserID>" -> the group stub rows (Group(dr, True)).
+CREATE OR REPLACE FUNCTION LoadStub_Groups(UserID integer)
+RETURNS TABLE (GroupID integer, ClientID integer, ParentID integer, ParentType integer, GroupName varchar, GroupCode varchar, GroupType integer,
+  UnitNamePlural varchar, UnitNameSingular varchar, UnitUniqueField varchar, UnitUniqueName varchar, CostCenterID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT g.GroupID, g.ClientID, g.ParentID, g.ParentType, g.GroupName, g.GroupCode, g.GroupType,
+    g.UnitNamePlural, g.UnitNameSingular, g.UnitUniqueField, g.UnitUniqueName, g.CostCenterID
+  FROM Groups g WHERE NOT g.IsDeleted ORDER BY g.GroupName
+$$;
+
+-- DataCore.Units.LoadStubs: "EXEC LoadStub_Units <GroupID>" -> the group's homes (Unit(row, True)).
+CREATE OR REPLACE FUNCTION LoadStub_Units(GroupID integer)
+RETURNS TABLE (UnitID integer, GroupID integer, ClientID integer, LotNumber integer, UnitNumber varchar, Address1 varchar, Block varchar,
+  CurrentPrimaryOwnerDisplayName text, Address2 varchar, City varchar, State varchar, ZipCode varchar, Country varchar, InActive boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT u.UnitID, u.GroupID, u.ClientID, u.LotNumber, u.UnitNumber, u.Address1, u.Block,
+    (SELECT trim(COALESCE(c.FirstName, '') || ' ' || COALESCE(c.LastName, '')) FROM UnitAccounts a JOIN LinkContactToUnitAccount l ON l.UnitAccountID = a.UnitAccountID
+       JOIN Contacts c ON c.ContactID = l.ContactID
+     WHERE a.UnitID = u.UnitID AND a.IsCurrent AND NOT a.IsDeleted AND NOT c.IsDeleted ORDER BY l.IsPrimary DESC, c.ContactID LIMIT 1),
+    u.Address2, u.City, u.State, u.ZipCode, u.Country, u.InActive
+  FROM Units u WHERE u.GroupID = $1 AND NOT u.IsDeleted ORDER BY u.LotNumber, u.UnitID
+$$;
+
+-- DataCore.UnitAccounts.LoadStubs: "EXEC LoadStub_UnitAccounts <UnitID>" -> the home's accounts.
+CREATE OR REPLACE FUNCTION LoadStub_UnitAccounts(UnitID integer)
+RETURNS TABLE (UnitAccountID integer, AccountType integer, AccountNumber varchar, UnitID integer, GroupID integer, ClientID integer,
+  StartDate timestamp, EndDate timestamp, IsCurrent boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT a.UnitAccountID, a.AccountType, a.AccountNumber, a.UnitID, COALESCE(a.GroupID, u.GroupID), a.ClientID, a.StartDate, a.EndDate, a.IsCurrent
+  FROM UnitAccounts a LEFT JOIN Units u ON u.UnitID = a.UnitID
+  WHERE a.UnitID = $1 AND NOT a.IsDeleted ORDER BY a.IsCurrent DESC, a.StartDate DESC NULLS LAST, a.UnitAccountID
+$$;
+
+-- DataCore.CommonAreas.LoadStubs: LoadStub_CommonAreas @GroupID -> the group's common areas.
+CREATE OR REPLACE FUNCTION LoadStub_CommonAreas(GroupID integer)
+RETURNS TABLE (CommonAreaID integer, GroupID integer, ClientID integer, Name varchar, Description text)
+LANGUAGE sql STABLE AS $$
+  SELECT a.CommonAreaID, a.GroupID, a.ClientID, a.Name, a.Description FROM CommonAreas a
+  WHERE a.GroupID = $1 AND NOT a.IsDeleted ORDER BY a.Name
+$$;
+
+-- DataCore.Contacts.LoadStubs: "EXEC LoadStub_Contacts <GroupID>" -> the contacts of the group's homes.
+CREATE OR REPLACE FUNCTION LoadStub_Contacts(GroupID integer)
+RETURNS TABLE (ContactID integer, DisplayName text, UnitAccountID integer, UnitID integer, GroupID integer, ClientID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ContactID, trim(COALESCE(c.FirstName, '') || ' ' || COALESCE(c.LastName, '')), a.UnitAccountID, u.UnitID, u.GroupID, u.ClientID
+  FROM Units u JOIN UnitAccounts a ON a.UnitID = u.UnitID AND NOT a.IsDeleted
+    JOIN LinkContactToUnitAccount l ON l.UnitAccountID = a.UnitAccountID JOIN Contacts c ON c.ContactID = l.ContactID
+  WHERE u.GroupID = $1 AND NOT u.IsDeleted AND NOT c.IsDeleted ORDER BY c.LastName, c.FirstName
+$$;
+
+-- frmDXMainTreeView.LoadAllDataUsers: "EXEC LoadAllDataUsers" -> FullUserName, EmployeeID of each employee.
+CREATE OR REPLACE FUNCTION LoadAllDataUsers() RETURNS TABLE (EmployeeID integer, FullUserName text)
+LANGUAGE sql STABLE AS $$
+  SELECT e.EmployeeID, trim(COALESCE(e.FirstName, '') || ' ' || COALESCE(e.LastName, '')) FROM Employees e
+  WHERE NOT e.IsDeleted ORDER BY e.LastName, e.FirstName
+$$;
+
+-- frmDXMainTreeView: GetClientIDsAndGroupIDsFromDivisionID @UserID, @DivisionID, @ShowInactive -> ID, IsGroup
+-- rows: the clients under the division (and its sub-divisions) and their groups.
+CREATE OR REPLACE FUNCTION GetClientIDsAndGroupIDsFromDivisionID(UserID integer, DivisionID integer, ShowInactive integer)
+RETURNS TABLE (ID integer, IsGroup boolean)
+LANGUAGE sql STABLE AS $$
+  WITH RECURSIVE divs AS (SELECT $2 AS DivisionID UNION SELECT d.DivisionID FROM Divisions d JOIN divs ON d.ParentID = divs.DivisionID AND NOT d.IsDeleted),
+  cl AS (SELECT c.ClientID FROM Clients c WHERE NOT c.IsDeleted AND ($3 <> 0 OR NOT c.InActive)
+         AND ((c.ParentType = 0 AND c.ParentID IN (SELECT DivisionID FROM divs)) OR c.DivisionID IN (SELECT DivisionID FROM divs)))
+  SELECT cl.ClientID, false FROM cl
+  UNION ALL SELECT g.GroupID, true FROM Groups g WHERE g.ClientID IN (SELECT ClientID FROM cl) AND NOT g.IsDeleted
+$$;
+
+-- frmDXMainTreeView: GetAssignedGroupIDsFromClientID @UserID, @ClientID, @ShowInactive -> the client's GroupID rows.
+CREATE OR REPLACE FUNCTION GetAssignedGroupIDsFromClientID(UserID integer, ClientID integer, ShowInactive integer)
+RETURNS TABLE (GroupID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT g.GroupID FROM Groups g JOIN Clients c ON c.ClientID = g.ClientID
+  WHERE g.ClientID = $2 AND NOT g.IsDeleted AND ($3 <> 0 OR NOT c.InActive) ORDER BY g.GroupID
+$$;
+
+-- frmDXMainTreeView drag and drop: "EXEC TreeNodeMoved 'D'|'C'|'G', id, newParentID, parentType, clientID, userID"
+-- puts the division, client or group under its new parent.
+CREATE OR REPLACE FUNCTION TreeNodeMoved(NodeType varchar, ID integer, ParentID integer, ParentType integer, ClientID integer, UserID integer) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF upper($1) = 'D' THEN
+    UPDATE Divisions d SET ParentID = $3 WHERE d.DivisionID = $2;
+  ELSIF upper($1) = 'C' THEN
+    UPDATE Clients c SET ParentID = $3, ParentType = $4, DivisionID = CASE WHEN $4 = 0 THEN $3 ELSE c.DivisionID END WHERE c.ClientID = $2;
+  ELSIF upper($1) = 'G' THEN
+    UPDATE Groups g SET ParentID = $3, ParentType = $4, ClientID = CASE WHEN $5 > 0 THEN $5 ELSE g.ClientID END WHERE g.GroupID = $2;
+  END IF;
+END $$;
+
+-- frmDXMainTreeView: "EXEC MoveUnitToGroup unitID, groupID, userID" moves the home (and its accounts) to the group.
+CREATE OR REPLACE FUNCTION MoveUnitToGroup(UnitID integer, GroupID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Units u SET GroupID = $2 WHERE u.UnitID = $1;
+  UPDATE UnitAccounts a SET GroupID = $2 WHERE a.UnitID = $1;
+$$;
+
+-- frmDXMainTreeView: "EXEC MoveCommonAreaToGroup commonAreaID, groupID, userID".
+CREATE OR REPLACE FUNCTION MoveCommonAreaToGroup(CommonAreaID integer, GroupID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE CommonAreas a SET GroupID = $2 WHERE a.CommonAreaID = $1
+$$;
+
+-- frmDXMainTreeView.CheckGroupForAccountingData: "EXEC [CheckForGroupAccountingActivity] <GroupID>" -> HasRelatedData:
+-- true when the group still holds homes, accounts or sub-groups.
+CREATE OR REPLACE FUNCTION CheckForGroupAccountingActivity(GroupID integer) RETURNS TABLE (HasRelatedData boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT EXISTS (SELECT 1 FROM Units u WHERE u.GroupID = $1 AND NOT u.IsDeleted)
+      OR EXISTS (SELECT 1 FROM UnitAccounts a WHERE a.GroupID = $1 AND NOT a.IsDeleted)
+      OR EXISTS (SELECT 1 FROM Groups g WHERE g.ParentType = 2 AND g.ParentID = $1 AND NOT g.IsDeleted)
+$$;
+
+-- frmDXMainTreeView delete: GetDivisionClientCount @DivisionID -> the clients and sub-divisions still under it.
+CREATE OR REPLACE FUNCTION GetDivisionClientCount(DivisionID integer) RETURNS integer
+LANGUAGE sql STABLE AS $$
+  SELECT ((SELECT count(*) FROM Clients c WHERE NOT c.IsDeleted AND c.ParentType = 0 AND c.ParentID = $1)
+        + (SELECT count(*) FROM Divisions d WHERE NOT d.IsDeleted AND d.ParentID = $1))::integer
+$$;
+
+-- DataCore.Groups.GetGroupFromChildID: FindParentGroupIDByChildID @UnitID -> the home's GroupID.
+CREATE OR REPLACE FUNCTION FindParentGroupIDByChildID(UnitID integer) RETURNS integer
+LANGUAGE sql STABLE AS $$
+  SELECT u.GroupID FROM Units u WHERE u.UnitID = $1
+$$;
+
+-- DataCore.Groups.GetGroupFromChildCAID: FindParentGroupIDByChildCAID @CAID -> the common area's GroupID.
+CREATE OR REPLACE FUNCTION FindParentGroupIDByChildCAID(CAID integer) RETURNS integer
+LANGUAGE sql STABLE AS $$
+  SELECT a.GroupID FROM CommonAreas a WHERE a.CommonAreaID = $1
+$$;
+
+-- ===== Search (frmSearch, ucSearchOwner, ucSearchGL, frmSearchAdvanced) =====
+
+-- The homeowner rows the searches filter: each account of a home with its contacts, client,
+-- group and division (shared by Search and LoadSearchData_Contacts).
+DROP VIEW IF EXISTS shell_SearchRows CASCADE;
+CREATE VIEW shell_SearchRows AS
+  SELECT d.DivisionID, d.Name AS DivisionName, cl.ClientID, cl.ClientName, cl.ClientCode, cl.LegalName, g.GroupID, g.GroupName, g.GroupCode,
+    u.UnitID, a.UnitAccountID, c.ContactID,
+    trim(COALESCE(c.FirstName, '') || ' ' || COALESCE(c.LastName, '')) AS Owner, c.FirstName, c.LastName,
+    u.Address1 AS Address, u.Address2, u.City, u.State, u.ZipCode, u.Country, u.LotNumber, u.UnitNumber, u.Block,
+    c.Address1 AS MailingAddress1, c.City AS MailingCity, c.State AS MailingState, c.ZipCode AS MailingZipCode, c.Email,
+    a.AccountNumber, a.PriorAccountNumber, a.AccountNumber2, a.SecurityCode, a.IsCurrent,
+    COALESCE(l.IsOwner, false) AS IsOwner, COALESCE(l.IsOccupant, false) AS IsOccupant
+  FROM UnitAccounts a JOIN Units u ON u.UnitID = a.UnitID AND NOT u.IsDeleted
+    JOIN Clients cl ON cl.ClientID = a.ClientID AND NOT cl.IsDeleted
+    LEFT JOIN Groups g ON g.GroupID = COALESCE(u.GroupID, a.GroupID)
+    LEFT JOIN Divisions d ON d.DivisionID = CASE WHEN cl.ParentType = 0 AND cl.ParentID > 0 THEN cl.ParentID ELSE cl.DivisionID END
+    LEFT JOIN LinkContactToUnitAccount l ON l.UnitAccountID = a.UnitAccountID AND NOT l.IsDeleted
+    LEFT JOIN Contacts c ON c.ContactID = l.ContactID AND NOT c.IsDeleted
+  WHERE NOT a.IsDeleted;
+
+-- frmSearch: "EXEC Search <type>, <everywhere>, <level>, <objectID>, '<text>', <userID>" -> the matching
+-- homeowner accounts. The type is the position of the search field in frmSearch's list (owner names,
+-- addresses, lot, unit, account numbers, division, client, group, codes, contact, e-mail, block); the
+-- level and ID (0 division, 1 client, 2 group) narrow it unless everywhere is set.
+CREATE OR REPLACE FUNCTION Search(SearchType integer, Everywhere boolean, SearchLevel integer, ObjectID integer, SearchText varchar, UserID integer)
+RETURNS TABLE (DivisionID integer, DivisionName varchar, ClientID integer, ClientName varchar, ClientCode varchar, GroupID integer, GroupName varchar,
+  GroupCode varchar, UnitID integer, UnitAccountID integer, Owner text, DisplayName text, Address varchar, City varchar, State varchar, ZipCode varchar,
+  Country varchar, LotNumber integer, UnitNumber varchar, Block varchar, AccountNumber varchar, PriorAccountNumber varchar, AccountNumber2 varchar,
+  SecurityCode varchar, Email varchar, IsCurrent boolean, CFValue text)
+LANGUAGE sql STABLE AS $$
+  SELECT s.DivisionID, s.DivisionName, s.ClientID, s.ClientName, s.ClientCode, s.GroupID, s.GroupName, s.GroupCode, s.UnitID, s.UnitAccountID,
+    s.Owner, s.Owner, s.Address, s.City, s.State, s.ZipCode, s.Country, s.LotNumber, s.UnitNumber, s.Block, s.AccountNumber, s.PriorAccountNumber,
+    s.AccountNumber2, s.SecurityCode, s.Email, s.IsCurrent, NULL::text
+  FROM shell_SearchRows s
+  WHERE (CASE $1 WHEN 0 THEN s.LastName WHEN 1 THEN s.FirstName WHEN 2 THEN s.Address WHEN 3 THEN s.MailingAddress1
+          WHEN 4 THEN s.LotNumber::text WHEN 5 THEN s.UnitNumber WHEN 6 THEN s.AccountNumber WHEN 7 THEN s.DivisionName
+          WHEN 8 THEN s.ClientName WHEN 9 THEN s.GroupName WHEN 10 THEN s.ClientCode WHEN 11 THEN s.GroupCode
+          WHEN 18 THEN s.SecurityCode WHEN 19 THEN s.PriorAccountNumber WHEN 24 THEN s.AccountNumber2 WHEN 25 THEN s.LastName
+          WHEN 26 THEN s.FirstName WHEN 27 THEN s.MailingAddress1 WHEN 28 THEN s.Email WHEN 31 THEN s.Block END) ILIKE '%' || $5 || '%'
+    AND ($2 OR $4 = 0 OR ($3 = 0 AND s.DivisionID = $4) OR ($3 = 1 AND s.ClientID = $4) OR ($3 = 2 AND s.GroupID = $4))
+  ORDER BY s.ClientName, s.LastName, s.AccountNumber
+$$;
+
+-- ucSearchOwner.LoadData: "EXEC LoadSearchData_Contacts <ClientID>, <ShowPriorOwners>, <UserID>" -> the homeowner
+-- rows its grid shows and its search boxes filter (ClientID 0: every client; prior owners only when asked).
+CREATE OR REPLACE FUNCTION LoadSearchData_Contacts(ClientID integer, ShowPriorOwners boolean, UserID integer)
+RETURNS TABLE (ContactID integer, UnitAccountID integer, UnitID integer, GroupID integer, ClientID integer, ClientName varchar, ClientCode varchar,
+  DisplayName text, FirstName1 varchar, MiddleInitial1 text, LastName1 varchar, FirstName2 text, MiddleInitial2 text, LastName2 text,
+  UnitAddress1 varchar, UnitAddress2 varchar, UnitCity varchar, UnitState varchar, UnitZipCode varchar, UnitNumber varchar, LotNumber integer,
+  MailingAddress1 varchar, MailingAddress2 text, MailingCity varchar, MailingState varchar, MailingZipCode varchar,
+  AccountNumber varchar, IsCurrent boolean, IsOwner boolean, IsOccupant boolean, IsRenter boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT s.ContactID, s.UnitAccountID, s.UnitID, s.GroupID, s.ClientID, s.ClientName, s.ClientCode, s.Owner, s.FirstName, ''::text, s.LastName, ''::text, ''::text, ''::text,
+    s.Address, s.Address2, s.City, s.State, s.ZipCode, s.UnitNumber, s.LotNumber, s.MailingAddress1, ''::text, s.MailingCity, s.MailingState, s.MailingZipCode,
+    s.AccountNumber, s.IsCurrent, s.IsOwner, s.IsOccupant, false
+  FROM shell_SearchRows s
+  WHERE ($1 = 0 OR s.ClientID = $1) AND ($2 OR s.IsCurrent) ORDER BY s.ClientName, s.LastName, s.FirstName
+$$;
+
+-- frmSearchAdvanced, Client tab: "EXEC LoadAdvSearchData_Clients <UserID>" -> ClientName, ClientCode, LegalName rows.
+CREATE OR REPLACE FUNCTION LoadAdvSearchData_Clients(UserID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, ClientCode varchar, LegalName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName, c.ClientCode, c.LegalName FROM Clients c WHERE NOT c.IsDeleted ORDER BY c.ClientName
+$$;
+
+-- frmSearchAdvanced, Group tab: "EXEC LoadAdvSearchData_Groups <UserID>" -> GroupName, GroupCode, ClientName, LegalName rows.
+CREATE OR REPLACE FUNCTION LoadAdvSearchData_Groups(UserID integer)
+RETURNS TABLE (GroupID integer, ClientID integer, GroupName varchar, GroupCode varchar, ClientName varchar, LegalName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT g.GroupID, g.ClientID, g.GroupName, g.GroupCode, c.ClientName, c.LegalName
+  FROM Groups g JOIN Clients c ON c.ClientID = g.ClientID AND NOT c.IsDeleted WHERE NOT g.IsDeleted ORDER BY c.ClientName, g.GroupName
+$$;
+
+-- frmSearchAdvanced, Division tab: "EXEC LoadAdvSearchData_Divisions <UserID>" -> Name rows.
+CREATE OR REPLACE FUNCTION LoadAdvSearchData_Divisions(UserID integer) RETURNS TABLE (DivisionID integer, Name varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT d.DivisionID, d.Name FROM Divisions d WHERE NOT d.IsDeleted ORDER BY d.Name
+$$;
+
+-- frmSearchAdvanced, Vendor tab: "EXEC LoadAdvSearchData_Vendors" -> CompanyName, Location, DBA, PrimaryContactName, VendorCode.
+CREATE OR REPLACE FUNCTION LoadAdvSearchData_Vendors()
+RETURNS TABLE (VendorID integer, CompanyName varchar, Location varchar, DBA varchar, PrimaryContactName varchar, VendorCode varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT v.VendorID, v.CompanyName, v.Location, v.DBA, v.PrimaryContactName, v.VendorCode FROM Vendors v WHERE NOT v.IsDeleted ORDER BY v.CompanyName
+$$;
+
+-- ucSearchGL.LoadData: "EXEC LoadSearchData_GLAccounts <ClientID>" -> the client's GL accounts (AccountID,
+-- AccountNumber, AccountName, AccountType, Description).
+CREATE OR REPLACE FUNCTION LoadSearchData_GLAccounts(ClientID integer)
+RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, Description text)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.ClientID, a.AccountNumber, a.AccountName, t.AccountType, a.Description FROM Accounts a
+    LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+  WHERE a.ClientID = $1 AND NOT a.IsDeleted ORDER BY a.AccountNumber
+$$;
+
+-- ===== Dashboards (ucAdmin, ucCompany and the other dashboards' fact sheets) =====
+
+-- ucCompany / ucClient / ucAcct / frmFactSheet: "EXEC LoadFactSheetItems <DashboardLevel>, <ItemID>, <UserID>" -> the
+-- level's fact sheet items, each with its Value read from SourceTable.SourceColumn of the item (row SourceIDColumn =
+-- ItemID), and the employee's choices (Show, ShowOnDashboard, UserPreferenceIsNull when none is stored).
+CREATE OR REPLACE FUNCTION LoadFactSheetItems(p_DashboardLevel integer, p_ItemID integer, p_UserID integer)
+RETURNS TABLE (ID integer, Field varchar, Value text, Dashboard boolean, DisplayOrder integer, Mobile boolean, API boolean, Edit boolean,
+  Editable boolean, SourceTable varchar, SourceColumn varchar, SourceIDColumn varchar, SourceID integer, JoinTable varchar, JoinColumn varchar,
+  JoinIDColumn varchar, StoredProc varchar, CFTypeID integer, DashboardLevel integer, Show boolean, ShowOnDashboard boolean, ShowOnFactSheet boolean,
+  UserPreferenceIsNull boolean)
+LANGUAGE plpgsql STABLE AS $$
+DECLARE r record; v text;
+BEGIN
+  FOR r IN SELECT f.*, p.Show AS PShow, p.ShowOnDashboard AS PShowOnDashboard, p.ShowOnFactSheet AS PShowOnFactSheet, p.FactSheetItemID AS PID
+           FROM FactSheetItems f LEFT JOIN FactSheetItemUserPreferences p ON p.FactSheetItemID = f.ID AND p.EmployeeID = $3
+           WHERE f.DashboardLevel = $1 AND NOT f.IsDeleted ORDER BY f.DisplayOrder, f.ID LOOP
+    v := NULL;
+    IF COALESCE(r.SourceTable, '') <> '' AND COALESCE(r.SourceColumn, '') <> '' AND COALESCE(r.SourceIDColumn, '') <> '' THEN
+      BEGIN
+        EXECUTE format('SELECT (%I)::text FROM %I WHERE %I = $1 LIMIT 1', lower(r.SourceColumn), lower(r.SourceTable), lower(r.SourceIDColumn)) INTO v USING $2;
+      EXCEPTION WHEN others THEN v := NULL;
+      END;
+    END IF;
+    ID := r.ID; Field := r.Field; Value := v; Dashboard := r.Dashboard; DisplayOrder := r.DisplayOrder; Mobile := r.Mobile; API := r.API;
+    Edit := r.Edit; Editable := r.Editable; SourceTable := r.SourceTable; SourceColumn := r.SourceColumn; SourceIDColumn := r.SourceIDColumn;
+    SourceID := $2; JoinTable := r.JoinTable; JoinColumn := r.JoinColumn; JoinIDColumn := r.JoinIDColumn; StoredProc := r.StoredProc;
+    CFTypeID := r.CFTypeID; DashboardLevel := r.DashboardLevel; Show := r.PShow; ShowOnDashboard := COALESCE(r.PShowOnDashboard, r.Dashboard);
+    ShowOnFactSheet := r.PShowOnFactSheet; UserPreferenceIsNull := r.PID IS NULL;
+    RETURN NEXT;
+  END LOOP;
+END $$;
+
+-- ucAdmin.CheckTasksActivated: "EXEC [CheckTasksActivated]" -> above 0 when the daily tasks are switched on (the
+-- 'TasksActivated' setting).
+CREATE OR REPLACE FUNCTION CheckTasksActivated() RETURNS integer
+LANGUAGE sql STABLE AS $$
+  SELECT count(*)::integer FROM Settings s WHERE s.SettingName = 'TasksActivated' AND lower(COALESCE(s.SettingValue, '')) IN ('1', 'true', 'yes')
+$$;
+
+-- ===== Settings, layouts and versions =====
+
+-- "EXEC LoadSetting '<name>'" -> the setting's value (no row when none is stored).
+CREATE OR REPLACE FUNCTION LoadSetting(SettingName varchar) RETURNS TABLE (SettingValue text)
+LANGUAGE sql STABLE AS $$
+  SELECT s.SettingValue FROM Settings s WHERE s.SettingName = $1 ORDER BY s.SettingID LIMIT 1
+$$;
+
+-- Data.GetUserSetting: GetUserSetting @UserID, @SettingID -> the user's value.
+CREATE OR REPLACE FUNCTION GetUserSetting(UserID integer, SettingID integer) RETURNS TABLE (SettingValue text)
+LANGUAGE sql STABLE AS $$
+  SELECT u.SettingValue FROM UserSettings u WHERE u.UserID = $1 AND u.SettingID = $2 LIMIT 1
+$$;
+
+-- Data.SaveUserSetting: SaveUserSetting @UserID, @SettingID, @SettingValue adds or replaces the user's value.
+CREATE OR REPLACE FUNCTION SaveUserSetting(UserID integer, SettingID integer, SettingValue text) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM UserSettings u WHERE u.UserID = $1 AND u.SettingID = $2;
+  INSERT INTO UserSettings (UserID, SettingID, SettingValue) VALUES ($1, $2, $3);
+$$;
+
+-- frmVersions / frmWhatsNew: "EXEC LoadVersions" -> VersionID, VersionNumber, VersionDate, URL, newest first.
+CREATE OR REPLACE FUNCTION LoadVersions() RETURNS TABLE (VersionID integer, VersionNumber varchar, VersionDate timestamp, URL varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT v.VersionID, v.VersionNumber, v.VersionDate, v.URL FROM Versions v WHERE NOT v.IsDeleted ORDER BY v.VersionDate DESC, v.VersionID DESC
+$$;
+
+-- ===== Users, roles and employees (frmUsers, frmRoles, employee lists) =====
+
+-- The employee rows the program's Employee(dr, ds) reads, with the login's user name and password.
+DROP VIEW IF EXISTS shell_EmployeeRows CASCADE;
+CREATE VIEW shell_EmployeeRows AS
+  SELECT e.*, l.Username, l.Password, trim(COALESCE(e.FirstName, '') || ' ' || COALESCE(e.LastName, '')) AS FullName
+  FROM Employees e LEFT JOIN Logins l ON l.UserType = 0 AND l.RefID = e.EmployeeID AND NOT l.IsDeleted
+  WHERE NOT e.IsDeleted;
+
+-- frmUsers and the employee lists: "EXEC LoadAllEmployees" -> every employee (active or not).
+CREATE OR REPLACE FUNCTION LoadAllEmployees() RETURNS SETOF shell_EmployeeRows
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM shell_EmployeeRows ORDER BY LastName, FirstName
+$$;
+
+-- The payee and manager lists: "EXEC LoadEmployees" -> the employees, with their Active flag.
+CREATE OR REPLACE FUNCTION LoadEmployees() RETURNS SETOF shell_EmployeeRows
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM shell_EmployeeRows ORDER BY LastName, FirstName
+$$;
+
+-- frmUsers: "EXEC LoadAllDivisionEmployeeAssignments" -> EmployeeID, DivisionID rows.
+CREATE OR REPLACE FUNCTION LoadAllDivisionEmployeeAssignments() RETURNS TABLE (EmployeeID integer, DivisionID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT d.EmployeeID, d.DivisionID FROM DivisionEmployeeAssignments d ORDER BY d.EmployeeID, d.DivisionID
+$$;
+
+-- frmUsers: "EXEC LoadAllRoles" -> RoleID, RoleName.
+CREATE OR REPLACE FUNCTION LoadAllRoles() RETURNS TABLE (RoleID integer, RoleName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT r.RoleID, r.RoleName FROM Roles r WHERE NOT r.IsDeleted ORDER BY r.RoleName
+$$;
+
+-- frmRoles: "EXEC LoadRoleProperties <CaliberExpress>" -> the role properties; those marked ExpressOnly only under Express.
+CREATE OR REPLACE FUNCTION LoadRoleProperties(CaliberExpress boolean)
+RETURNS TABLE (RolePropertyID integer, RolePropertyName varchar, Description text, AccountingFunction boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT p.RolePropertyID, p.RolePropertyName, p.Description, p.AccountingFunction FROM RoleProperties p
+  WHERE $1 OR NOT p.ExpressOnly ORDER BY p.RolePropertyName
+$$;
+
+-- frmRoles.Save: SaveRole @RoleID (0: new), @RoleName, @UserID; @NewRoleID out.
+CREATE OR REPLACE FUNCTION SaveRole(RoleID integer, RoleName varchar, UserID integer, OUT NewRoleID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE($1, 0) = 0 THEN
+    INSERT INTO Roles (RoleName, CreatedBy) VALUES ($2, $3) RETURNING Roles.RoleID INTO NewRoleID;
+  ELSE
+    UPDATE Roles r SET RoleName = $2 WHERE r.RoleID = $1;
+    NewRoleID := $1;
+  END IF;
+END $$;
+
+-- frmRoles: "EXEC SetRoleToRolePropertiesLookup roleID, rolePropertyID, checked" links or unlinks the property.
+CREATE OR REPLACE FUNCTION SetRoleToRolePropertiesLookup(RoleID integer, RolePropertyID integer, IsSet boolean) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM RoleToRolePropertiesLookup l WHERE l.RoleID = $1 AND l.RolePropertyID = $2;
+  INSERT INTO RoleToRolePropertiesLookup (RoleID, RolePropertyID) SELECT $1, $2 WHERE $3;
+$$;
+
+-- frmUsers: "EXEC LoadAssignments <EmployeeID>" -> AssignType (0 client, 1 group), AssignID, ClientName, GroupName.
+CREATE OR REPLACE FUNCTION LoadAssignments(EmployeeID integer)
+RETURNS TABLE (AssignType integer, AssignID integer, ClientName varchar, GroupName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AssignType, a.AssignID, c.ClientName, g.GroupName FROM UserAssignments a
+    LEFT JOIN Clients c ON a.AssignType = 0 AND c.ClientID = a.AssignID LEFT JOIN Groups g ON a.AssignType = 1 AND g.GroupID = a.AssignID
+  WHERE a.EmployeeID = $1 ORDER BY a.AssignType, COALESCE(c.ClientName, g.GroupName)
+$$;
+
+-- frmUsers: "EXEC InsertUserAssignment employeeID, assignType, assignID".
+CREATE OR REPLACE FUNCTION InsertUserAssignment(EmployeeID integer, AssignType integer, AssignID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO UserAssignments (EmployeeID, AssignType, AssignID) SELECT $1, $2, $3
+  WHERE NOT EXISTS (SELECT 1 FROM UserAssignments a WHERE a.EmployeeID = $1 AND a.AssignType = $2 AND a.AssignID = $3)
+$$;
+
+-- frmUsers: "EXEC DeleteUserAssignment employeeID, assignType, assignID"; -1, -1 removes all of the employee's.
+CREATE OR REPLACE FUNCTION DeleteUserAssignment(EmployeeID integer, AssignType integer, AssignID integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM UserAssignments a WHERE a.EmployeeID = $1 AND (($2 = -1 AND $3 = -1) OR (a.AssignType = $2 AND a.AssignID = $3))
+$$;
+
+-- The clients an employee may see: all for one who sees all data, else the assigned clients and the clients of
+-- the assigned groups (ucAdmin, frmSelectClients, the alert engine: SELECT * FROM udfGetAssignedClients(user)).
+CREATE OR REPLACE FUNCTION udfGetAssignedClients(UserID integer) RETURNS TABLE (ClientID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID FROM Clients c WHERE NOT c.IsDeleted AND (
+    EXISTS (SELECT 1 FROM Employees e WHERE e.EmployeeID = $1 AND e.AllData)
+    OR c.ClientID IN (SELECT a.AssignID FROM UserAssignments a WHERE a.EmployeeID = $1 AND a.AssignType = 0)
+    OR c.ClientID IN (SELECT g.ClientID FROM UserAssignments a JOIN Groups g ON g.GroupID = a.AssignID WHERE a.EmployeeID = $1 AND a.AssignType = 1))
+$$;
+
+-- frmUsers and the usage report: "EXEC LoadEmployeeUsageLog employeeID, roleID, 'from', 'to'" -> Employee, Action,
+-- ActionDate, Duration (0 for employee or role: all).
+CREATE OR REPLACE FUNCTION LoadEmployeeUsageLog(EmployeeID integer, RoleID integer, StartDate timestamp, EndDate timestamp)
+RETURNS TABLE (EmployeeID integer, Employee text, Action text, ActionDate timestamp, Duration text)
+LANGUAGE sql STABLE AS $$
+  SELECT g.EmployeeID, trim(COALESCE(e.FirstName, '') || ' ' || COALESCE(e.LastName, '')),
+    CASE g.UsageType WHEN 0 THEN 'Logged In' ELSE 'Logged Out' END, g.UsageDate, ''::text
+  FROM EmployeeUsageLog g JOIN Employees e ON e.EmployeeID = g.EmployeeID
+  WHERE ($1 = 0 OR g.EmployeeID = $1) AND ($2 = 0 OR e.RoleID = $2) AND g.UsageDate >= $3 AND g.UsageDate < $4 + interval '1 day'
+  ORDER BY g.UsageDate DESC
+$$;
+
+-- Functions.ValidateUsernameUniqueness: @RefType, @RefID, @Username; @IsGood, @Suggestion out. The name is good
+-- when no other login holds it; else a free name with a number is suggested.
+CREATE OR REPLACE FUNCTION ValidateUsernameUniqueness(RefType integer, RefID integer, Username varchar, OUT IsGood boolean, OUT Suggestion varchar)
+LANGUAGE plpgsql STABLE AS $$
+DECLARE n integer := 1;
+BEGIN
+  IsGood := NOT EXISTS (SELECT 1 FROM Logins l WHERE lower(l.Username) = lower($3) AND NOT l.IsDeleted AND NOT (l.UserType = $1 AND l.RefID = $2));
+  Suggestion := '';
+  IF NOT IsGood THEN
+    WHILE EXISTS (SELECT 1 FROM Logins l WHERE lower(l.Username) = lower($3 || n) AND NOT l.IsDeleted) LOOP n := n + 1; END LOOP;
+    Suggestion := $3 || n;
+  END IF;
+END $$;
+
+-- Data.ChangePassword: UpdatePassword @RefID, @UserType, @NewPassword (the ENCRYPT64 form) on the user's login.
+CREATE OR REPLACE FUNCTION UpdatePassword(RefID integer, UserType integer, NewPassword varchar) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Logins l SET Password = $3 WHERE l.RefID = $1 AND l.UserType = $2 AND NOT l.IsDeleted
+$$;
+
+-- ===== API configuration (frmAPIConfig, frmAPIAdvanced, frmAPIAdvanced2) =====
+
+-- frmAPIConfig: "EXEC LoadAPIUsers" -> the API users with their login's Username and Password.
+CREATE OR REPLACE FUNCTION LoadAPIUsers()
+RETURNS TABLE (APIUserID integer, APIUserName varchar, APICode varchar, Active boolean, APIUserState integer, LoginID integer, Username varchar,
+  Password varchar, ContactName varchar, ContactEmail varchar, ContactPhone varchar, AllAreas boolean, AllClients boolean, ReadOnly boolean, LastUseDate timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT a.APIUserID, a.APIUserName, a.APICode, a.Active, a.APIUserState, l.LoginID, l.Username, l.Password, a.ContactName, a.ContactEmail,
+    a.ContactPhone, a.AllAreas, a.AllClients, a.ReadOnly, a.LastUseDate
+  FROM APIUsers a LEFT JOIN Logins l ON l.LoginID = a.LoginID AND NOT l.IsDeleted
+  WHERE NOT a.IsDeleted ORDER BY a.APIUserName
+$$;
+
+-- frmAPIConfig.Save: "EXEC SaveAPIUser id (0: new), name, code, active, state, username, password, userID, contact name,
+-- e-mail, phone" saves the user and its login (none for the pass-through state, username '').
+CREATE OR REPLACE FUNCTION SaveAPIUser(p_APIUserID integer, p_APIUserName varchar, p_APICode varchar, p_Active boolean, p_APIUserState integer,
+  p_Username varchar, p_Password varchar, p_UserID integer, p_ContactName varchar, p_ContactEmail varchar, p_ContactPhone varchar)
+RETURNS TABLE (APIUserID integer)
+LANGUAGE plpgsql AS $$
+DECLARE id integer := p_APIUserID; lid integer;
+BEGIN
+  IF COALESCE(id, 0) = 0 THEN
+    INSERT INTO APIUsers (APIUserName, APICode, Active, APIUserState, ContactName, ContactEmail, ContactPhone, CreatedBy)
+    VALUES (p_APIUserName, p_APICode, p_Active, p_APIUserState, p_ContactName, p_ContactEmail, p_ContactPhone, p_UserID) RETURNING APIUsers.APIUserID INTO id;
+  ELSE
+    UPDATE APIUsers a SET APIUserName = p_APIUserName, APICode = p_APICode, Active = p_Active, APIUserState = p_APIUserState,
+      ContactName = p_ContactName, ContactEmail = p_ContactEmail, ContactPhone = p_ContactPhone, LastModified = LOCALTIMESTAMP, ModifiedBy = p_UserID
+    WHERE a.APIUserID = id;
+  END IF;
+  SELECT a.LoginID INTO lid FROM APIUsers a WHERE a.APIUserID = id;
+  IF COALESCE(p_Username, '') = '' THEN
+    UPDATE Logins l SET IsDeleted = true WHERE l.LoginID = lid;
+    UPDATE APIUsers a SET LoginID = NULL WHERE a.APIUserID = id;
+  ELSIF lid IS NULL THEN
+    INSERT INTO Logins (Username, Password, UserType, RefID) VALUES (p_Username, p_Password, 4, id) RETURNING Logins.LoginID INTO lid;
+    UPDATE APIUsers a SET LoginID = lid WHERE a.APIUserID = id;
+  ELSE
+    UPDATE Logins l SET Username = p_Username, Password = p_Password, IsDeleted = false WHERE l.LoginID = lid;
+  END IF;
+  APIUserID := id;
+  RETURN NEXT;
+END $$;
+
+-- frmAPIConfig: "EXEC DeleteAPIUser apiUserID, userID" flags the user and its login deleted.
+CREATE OR REPLACE FUNCTION DeleteAPIUser(APIUserID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Logins l SET IsDeleted = true WHERE l.LoginID = (SELECT a.LoginID FROM APIUsers a WHERE a.APIUserID = $1);
+  UPDATE APIUsers a SET IsDeleted = true, LastModified = LOCALTIMESTAMP, ModifiedBy = $2 WHERE a.APIUserID = $1;
+$$;
+
+-- frmAPIConfig: "EXEC SetAllAPIUserActiveFlag active, userID" switches every API user on or off.
+CREATE OR REPLACE FUNCTION SetAllAPIUserActiveFlag(Active boolean, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE APIUsers a SET Active = $1, LastModified = LOCALTIMESTAMP, ModifiedBy = $2 WHERE NOT a.IsDeleted
+$$;
+
+-- frmAPIAdvanced: "EXEC LoadAPIMethods" -> APIMethodID, APIMethod, Description, Type.
+CREATE OR REPLACE FUNCTION LoadAPIMethods() RETURNS TABLE (APIMethodID integer, APIMethod varchar, Description text, Type integer)
+LANGUAGE sql STABLE AS $$
+  SELECT m.APIMethodID, m.APIMethod, m.Description, m.Type FROM APIMethods m ORDER BY m.APIMethod
+$$;
+
+-- frmAPIAdvanced: "EXEC LoadAPIUserToAPIMethods <APIUserID>" -> the APIMethodID rows the user is denied.
+CREATE OR REPLACE FUNCTION LoadAPIUserToAPIMethods(APIUserID integer) RETURNS TABLE (APIUserID integer, APIMethodID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT l.APIUserID, l.APIMethodID FROM LinkAPIUserToAPIMethod l WHERE l.APIUserID = $1 ORDER BY l.APIMethodID
+$$;
+
+-- frmAPIAdvanced: "EXEC DeleteLinksToAPIUser <APIUserID>" clears the denied methods before they are set again.
+CREATE OR REPLACE FUNCTION DeleteLinksToAPIUser(APIUserID integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM LinkAPIUserToAPIMethod l WHERE l.APIUserID = $1
+$$;
+
+-- frmAPIAdvanced: "EXEC SetLinkToAPIUser apiUserID, apiMethodID" denies the method.
+CREATE OR REPLACE FUNCTION SetLinkToAPIUser(APIUserID integer, APIMethodID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO LinkAPIUserToAPIMethod (APIUserID, APIMethodID) SELECT $1, $2
+  WHERE NOT EXISTS (SELECT 1 FROM LinkAPIUserToAPIMethod l WHERE l.APIUserID = $1 AND l.APIMethodID = $2)
+$$;
+
+-- frmAPIAdvanced2: "EXEC LoadAPIAreas" -> APIAreaID, ParentID, AreaName (the area tree).
+CREATE OR REPLACE FUNCTION LoadAPIAreas() RETURNS TABLE (APIAreaID integer, ParentID integer, AreaName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.APIAreaID, a.ParentID, a.AreaName FROM APIAreas a ORDER BY a.AreaName
+$$;
+
+-- frmAPIAdvanced2: "EXEC LoadAPIUserAreas <APIUserID>" -> the APIAreaID rows the user may reach.
+CREATE OR REPLACE FUNCTION LoadAPIUserAreas(APIUserID integer) RETURNS TABLE (APIAreaID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT l.APIAreaID FROM LinkAPIUserToAPIArea l WHERE l.APIUserID = $1 ORDER BY l.APIAreaID
+$$;
+
+-- frmAPIAdvanced2: "EXEC LoadAPIUserClients <APIUserID>" -> the ClientID rows the user may reach.
+CREATE OR REPLACE FUNCTION LoadAPIUserClients(APIUserID integer) RETURNS TABLE (ClientID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT l.ClientID FROM LinkAPIUserToClient l WHERE l.APIUserID = $1 ORDER BY l.ClientID
+$$;
+
+-- frmAPIAdvanced2: "EXEC SetAPIUserToAreaLinks apiUserID, areaID, checked" links or unlinks the area.
+CREATE OR REPLACE FUNCTION SetAPIUserToAreaLinks(APIUserID integer, APIAreaID integer, IsSet boolean) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM LinkAPIUserToAPIArea l WHERE l.APIUserID = $1 AND l.APIAreaID = $2;
+  INSERT INTO LinkAPIUserToAPIArea (APIUserID, APIAreaID) SELECT $1, $2 WHERE $3;
+$$;
+
+-- frmAPIAdvanced2: "EXEC SetAPIUserToClientLinks apiUserID, clientID, checked" links or unlinks the client.
+CREATE OR REPLACE FUNCTION SetAPIUserToClientLinks(APIUserID integer, ClientID integer, IsSet boolean) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM LinkAPIUserToClient l WHERE l.APIUserID = $1 AND l.ClientID = $2;
+  INSERT INTO LinkAPIUserToClient (APIUserID, ClientID) SELECT $1, $2 WHERE $3;
+$$;
+
+-- ===== Client lists, divisions and company tools =====
+
+-- frmAPIAdvanced2 and the client pickers: "EXEC LoadActiveClientList" -> ClientID, ClientName of the clients in use.
+CREATE OR REPLACE FUNCTION LoadActiveClientList() RETURNS TABLE (ClientID integer, ClientName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName FROM Clients c WHERE NOT c.IsDeleted AND NOT c.InActive ORDER BY c.ClientName
+$$;
+
+-- frmClientList: "EXEC LoadClientList <UserID>, <DivisionID>" -> the clients (of the division, or all for 0) with their
+-- division's Name and their Manager.
+CREATE OR REPLACE FUNCTION LoadClientList(UserID integer, DivisionID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, ClientCode varchar, DivisionID integer, Name varchar, ManagerID integer, Manager text)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName, c.ClientCode, c.DivisionID, d.Name, c.ManagerID, trim(COALESCE(e.FirstName, '') || ' ' || COALESCE(e.LastName, ''))
+  FROM Clients c LEFT JOIN Divisions d ON d.DivisionID = c.DivisionID LEFT JOIN Employees e ON e.EmployeeID = c.ManagerID
+  WHERE NOT c.IsDeleted AND ($2 = 0 OR c.DivisionID = $2) ORDER BY d.Name, c.ClientName
+$$;
+
+-- Division pickers and client listings: "EXEC LoadDivisions <UserID>, <ParentID>" -> DivisionID, Name, ParentID, ChildCount
+-- (clients), DivChildCount (sub-divisions); every division for parent 0, else the parent's sub-divisions.
+CREATE OR REPLACE FUNCTION LoadDivisions(UserID integer, ParentID integer)
+RETURNS TABLE (DivisionID integer, Name varchar, ParentID integer, DivisionType integer, MainModule integer, ChildCount bigint, DivChildCount bigint)
+LANGUAGE sql STABLE AS $$
+  SELECT d.DivisionID, d.Name, d.ParentID, d.DivisionType, d.MainModule,
+    (SELECT count(*) FROM Clients c WHERE NOT c.IsDeleted AND c.DivisionID = d.DivisionID),
+    (SELECT count(*) FROM Divisions s WHERE NOT s.IsDeleted AND s.ParentID = d.DivisionID)
+  FROM Divisions d WHERE NOT d.IsDeleted AND ($2 = 0 OR d.ParentID = $2) ORDER BY d.Name
+$$;
+
+-- frmSetDriveOrder: "EXEC [SetDriveOrder] unitID, order, userID" stores the home's place on the drive route.
+CREATE OR REPLACE FUNCTION SetDriveOrder(UnitID integer, DriveOrder integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Units u SET DriveOrder = $2 WHERE u.UnitID = $1
+$$;
+
+-- frmMappingTypes: LoadMVCMappingTypes -> ClientID, ClientName, MapType of each client.
+CREATE OR REPLACE FUNCTION LoadMVCMappingTypes() RETURNS TABLE (ClientID integer, ClientName varchar, MapType integer)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName, c.MapType FROM Clients c WHERE NOT c.IsDeleted ORDER BY c.ClientName
+$$;
+
+-- frmMappingTypes: "EXEC [SaveMVCMappingType] clientID, mapType, userID".
+CREATE OR REPLACE FUNCTION SaveMVCMappingType(ClientID integer, MapType integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Clients c SET MapType = $2 WHERE c.ClientID = $1
+$$;
+
+-- frmPhoneEmailTool and the data import: "EXEC LoadPhoneTypes" -> PhoneTypeID, PhoneType.
+CREATE OR REPLACE FUNCTION LoadPhoneTypes() RETURNS TABLE (PhoneTypeID integer, PhoneType varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT p.PhoneTypeID, p.PhoneType FROM PhoneTypes p WHERE NOT p.IsDeleted ORDER BY p.PhoneTypeID
+$$;
+
+-- frmChangeDivisionInfo: "EXEC LoadDivisionTypes" -> DivisionTypeID, DivisionType.
+CREATE OR REPLACE FUNCTION LoadDivisionTypes() RETURNS TABLE (DivisionTypeID integer, DivisionType varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT t.DivisionTypeID, t.DivisionType FROM DivisionTypes t ORDER BY t.DivisionType
+$$;
+
+-- frmChangeDivisionInfo: InsertDivisionType @UserID, @DivisionType; @NewID out.
+CREATE OR REPLACE FUNCTION InsertDivisionType(UserID integer, DivisionType varchar, OUT NewID integer)
+LANGUAGE sql AS $$
+  INSERT INTO DivisionTypes (DivisionType) VALUES ($2) RETURNING DivisionTypeID
+$$;
+
+-- frmChangeDivisionInfo: "EXEC CountDivisionsWithDivisionType <DivisionTypeID>" -> the divisions of that type.
+CREATE OR REPLACE FUNCTION CountDivisionsWithDivisionType(DivisionTypeID integer) RETURNS integer
+LANGUAGE sql STABLE AS $$
+  SELECT count(*)::integer FROM Divisions d WHERE d.DivisionType = $1 AND NOT d.IsDeleted
+$$;
+
+-- frmChangeDivisionInfo: "EXEC UpdateDivisionsWithDivisionType newTypeID, oldTypeID, userID" moves the divisions of the
+-- old type to the new one.
+CREATE OR REPLACE FUNCTION UpdateDivisionsWithDivisionType(NewDivisionType integer, OldDivisionType integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Divisions d SET DivisionType = $1, LastModified = LOCALTIMESTAMP, ModifiedBy = $3 WHERE d.DivisionType = $2
+$$;
+
+-- MiniGlobals.CustomerID: "EXEC LoadCustomerID" -> the stored (ENCRYPT64) customer ID ('' when none).
+CREATE OR REPLACE FUNCTION LoadCustomerID() RETURNS TABLE (CustomerID text)
+LANGUAGE sql STABLE AS $$
+  SELECT s.SettingValue FROM Settings s WHERE s.SettingName = 'CustomerID' ORDER BY s.SettingID LIMIT 1
+$$;
+
+-- MiniGlobals.CustomerID: "EXEC SaveCustomerID '<ENCRYPT64 value>'" stores it.
+CREATE OR REPLACE FUNCTION SaveCustomerID(CustomerID varchar) RETURNS void
+LANGUAGE sql AS $$
+  SELECT SetSettingValue('CustomerID', $1)
+$$;
+
+-- The e-mail senders: "EXEC [GetEmployeeEmailAddress] <EmployeeID>" -> the employee's e-mail address.
+CREATE OR REPLACE FUNCTION GetEmployeeEmailAddress(EmployeeID integer) RETURNS TABLE (Email varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT e.Email::varchar FROM Employees e WHERE e.EmployeeID = $1
+$$;
+
+-- ===== Labels of a group (frmDXMainTreeView, AddLabelInfo) =====
+
+-- The contacts of a group's current accounts with both addresses (the contact's mailing address, the home's
+-- Unit* address), for the label lists.
+DROP VIEW IF EXISTS shell_LabelRows CASCADE;
+CREATE VIEW shell_LabelRows AS
+  SELECT u.GroupID, g.GroupName, cl.ClientCode, a.AccountNumber, u.LotNumber, u.ParcelNumber,
+    COALESCE(c.DisplayName, trim(COALESCE(c.FirstName, '') || ' ' || COALESCE(c.LastName, ''))) AS DisplayName, c.FirstName1, c.LastName,
+    c.InCareOf, CASE WHEN c.SameAsUnit THEN u.Address1 ELSE c.Address1 END AS Address1, CASE WHEN c.SameAsUnit THEN u.Address2 ELSE c.Address2 END AS Address2,
+    CASE WHEN c.SameAsUnit THEN u.City ELSE c.City END AS City, CASE WHEN c.SameAsUnit THEN u.State ELSE c.State END AS State,
+    CASE WHEN c.SameAsUnit THEN u.ZipCode ELSE c.ZipCode END AS ZipCode, CASE WHEN c.SameAsUnit THEN u.Country ELSE c.Country END AS Country,
+    u.UnitNumber, u.Address1 AS UnitAddress1, u.Address2 AS UnitAddress2, u.City AS UnitCity, u.State AS UnitState, u.ZipCode AS UnitZipCode,
+    u.UnitNumber AS UnitUnitNumber, u.Country AS UnitCountry, false AS IsACH,
+    COALESCE(l.IsOwner, false) AS IsOwner, COALESCE(l.IsOccupant, false) AS IsOccupant, l.IsRenter AS Renter, l.Is3rdParty,
+    (COALESCE(c.OK2Email, false) AND COALESCE(c.Email1, '') <> '') AS GetsEmail
+  FROM Units u JOIN UnitAccounts a ON a.UnitID = u.UnitID AND a.IsCurrent AND NOT a.IsDeleted
+    JOIN LinkContactToUnitAccount l ON l.UnitAccountID = a.UnitAccountID AND NOT l.IsDeleted JOIN Contacts c ON c.ContactID = l.ContactID AND NOT c.IsDeleted
+    JOIN Clients cl ON cl.ClientID = u.ClientID LEFT JOIN Groups g ON g.GroupID = u.GroupID
+  WHERE NOT u.IsDeleted;
+
+-- "EXEC LoadAddressesForLabels_Owners <GroupID>" -> the owners of the group's homes.
+CREATE OR REPLACE FUNCTION LoadAddressesForLabels_Owners(GroupID integer) RETURNS SETOF shell_LabelRows
+LANGUAGE sql STABLE AS $$ SELECT * FROM shell_LabelRows r WHERE r.GroupID = $1 AND r.IsOwner ORDER BY r.LotNumber, r.DisplayName $$;
+
+-- "EXEC [LoadAddressesForLabels_OwnersOmitEmail] <GroupID>" -> the owners who get no e-mail.
+CREATE OR REPLACE FUNCTION LoadAddressesForLabels_OwnersOmitEmail(GroupID integer) RETURNS SETOF shell_LabelRows
+LANGUAGE sql STABLE AS $$ SELECT * FROM shell_LabelRows r WHERE r.GroupID = $1 AND r.IsOwner AND NOT r.GetsEmail ORDER BY r.LotNumber, r.DisplayName $$;
+
+-- "EXEC LoadAddressesForLabels_Occupants <GroupID>, <ShowResident>" -> the occupants (renters only unless residents are
+-- shown too).
+CREATE OR REPLACE FUNCTION LoadAddressesForLabels_Occupants(GroupID integer, ShowResident boolean) RETURNS SETOF shell_LabelRows
+LANGUAGE sql STABLE AS $$ SELECT * FROM shell_LabelRows r WHERE r.GroupID = $1 AND r.IsOccupant AND ($2 OR r.Renter OR NOT r.IsOwner) ORDER BY r.LotNumber, r.DisplayName $$;
+
+-- "EXEC [LoadAddressesForLabels_OccupantsOmitEmail] <GroupID>, <ShowResident>" -> those of them who get no e-mail.
+CREATE OR REPLACE FUNCTION LoadAddressesForLabels_OccupantsOmitEmail(GroupID integer, ShowResident boolean) RETURNS SETOF shell_LabelRows
+LANGUAGE sql STABLE AS $$ SELECT * FROM shell_LabelRows r WHERE r.GroupID = $1 AND r.IsOccupant AND ($2 OR r.Renter OR NOT r.IsOwner) AND NOT r.GetsEmail ORDER BY r.LotNumber, r.DisplayName $$;
+
+-- "EXEC [LoadAddressesForLabels_ThirdParty] <GroupID>" -> the accounts' third-party contacts.
+CREATE OR REPLACE FUNCTION LoadAddressesForLabels_ThirdParty(GroupID integer) RETURNS SETOF shell_LabelRows
+LANGUAGE sql STABLE AS $$ SELECT * FROM shell_LabelRows r WHERE r.GroupID = $1 AND r.Is3rdParty ORDER BY r.LotNumber, r.DisplayName $$;
+
+-- "EXEC [LoadAddressesForLabels_ThirdPartyOmitEmail] <GroupID>" -> those of them who get no e-mail.
+CREATE OR REPLACE FUNCTION LoadAddressesForLabels_ThirdPartyOmitEmail(GroupID integer) RETURNS SETOF shell_LabelRows
+LANGUAGE sql STABLE AS $$ SELECT * FROM shell_LabelRows r WHERE r.GroupID = $1 AND r.Is3rdParty AND NOT r.GetsEmail ORDER BY r.LotNumber, r.DisplayName $$;
+
+-- "EXEC LoadAddressesForLabels_ClientContacts <ClientID>, <ContactGroupID or 0>, <IncludeExpired>" -> the client's contacts.
+CREATE OR REPLACE FUNCTION LoadAddressesForLabels_ClientContacts(ClientID integer, ClientContactGroupID integer, IncludeExpired boolean)
+RETURNS TABLE (Name varchar, Title text, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar, UnitNumber varchar, Country varchar, ClientCode varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT cc.Name, ''::text, cc.Address1, cc.Address2, cc.City, cc.State, cc.ZipCode, cc.UnitNumber, cc.Country, c.ClientCode
+  FROM ClientContacts cc JOIN Clients c ON c.ClientID = cc.ClientID WHERE cc.ClientID = $1 AND NOT COALESCE(cc.IsDeleted, false) ORDER BY cc.Name
+$$;
+
+-- "EXEC [LoadAddressesForLabels_ClientContactsOmitEmail] ..." -> the same (a client contact's e-mail is not kept here).
+CREATE OR REPLACE FUNCTION LoadAddressesForLabels_ClientContactsOmitEmail(ClientID integer, ClientContactGroupID integer, IncludeExpired boolean)
+RETURNS TABLE (Name varchar, Title text, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar, UnitNumber varchar, Country varchar, ClientCode varchar)
+LANGUAGE sql STABLE AS $$ SELECT * FROM LoadAddressesForLabels_ClientContacts($1, $2, $3) $$;
+
+-- ===== E-mail alerts and letters to a part of the tree (frmDXMainTreeView) =====
+
+-- The homeowner contacts the recipient lists choose from: both addresses, the e-mail addresses, the role flags
+-- and where the account sits in the tree. RefType 0 / RefID: the contact.
+DROP VIEW IF EXISTS shell_RecipientRows CASCADE;
+CREATE VIEW shell_RecipientRows AS
+  SELECT 0 AS RefType, c.ContactID AS RefID, COALESCE(c.DisplayName, trim(COALESCE(c.FirstName, '') || ' ' || COALESCE(c.LastName, ''))) AS DisplayName,
+    c.FirstName, c.LastName, c.InCareOf, cl.ClientName, trim(COALESCE(e.FirstName, '') || ' ' || COALESCE(e.LastName, '')) AS Manager,
+    u.LotNumber, u.UnitNumber, u.Address1, u.Address2, u.City, u.State, u.ZipCode, u.Country,
+    u.Address1 AS UnitAddress1, u.Address2 AS UnitAddress2, u.City AS UnitCity, u.State AS UnitState, u.ZipCode AS UnitZipCode,
+    u.Country AS UnitCountry, u.UnitNumber AS UnitUnitNumber,
+    CASE WHEN c.SameAsUnit THEN u.Address1 ELSE c.Address1 END AS MailingAddress1, CASE WHEN c.SameAsUnit THEN u.Address2 ELSE c.Address2 END AS MailingAddress2,
+    CASE WHEN c.SameAsUnit THEN u.City ELSE c.City END AS MailingCity, CASE WHEN c.SameAsUnit THEN u.State ELSE c.State END AS MailingState,
+    concat_ws(';', NULLIF(c.Email1, ''), NULLIF(c.Email2, '')) AS Emails,
+    l.IsOwner, l.IsOccupant, l.IsRenter, l.Is3rdParty, a.IsCurrent, u.DistrictNumber, u.GroupID, u.ClientID, cl.DivisionID
+  FROM Units u JOIN UnitAccounts a ON a.UnitID = u.UnitID AND NOT a.IsDeleted
+    JOIN LinkContactToUnitAccount l ON l.UnitAccountID = a.UnitAccountID AND NOT l.IsDeleted JOIN Contacts c ON c.ContactID = l.ContactID AND NOT c.IsDeleted
+    JOIN Clients cl ON cl.ClientID = u.ClientID LEFT JOIN Employees e ON e.EmployeeID = cl.ManagerID
+  WHERE NOT u.IsDeleted;
+
+-- "EXEC LoadEmailAlertRecipients group, client, division, owners, allOwners, occupants, clientContacts, allClientContacts,
+-- contactGroupID, contactGroupName, vendors, expiredInsurance, expiringInsurance, expiringDays, achFilter, district, userID,
+-- thirdParty" -> the homeowner contacts of the narrowest part given (group, else client, else division, else all): owners
+-- (of current accounts, or of all with allOwners), occupants and third parties as asked, in the district when one is given.
+CREATE OR REPLACE FUNCTION LoadEmailAlertRecipients(GroupID integer, ClientID integer, DivisionID integer, Owners boolean, AllOwners boolean,
+  Occupants boolean, ClientContacts boolean, AllClientContacts boolean, ClientContactGroupID integer, ClientContactGroupName varchar, Vendors boolean,
+  ExpiredInsurance boolean, ExpiringInsurance boolean, ExpiringDays integer, ACHFilter integer, DistrictNumber varchar, UserID integer, ThirdParty boolean)
+RETURNS SETOF shell_RecipientRows
+LANGUAGE sql STABLE AS $$
+  SELECT r.* FROM shell_RecipientRows r
+  WHERE (CASE WHEN COALESCE($1, 0) > 0 THEN r.GroupID = $1 WHEN COALESCE($2, 0) > 0 THEN r.ClientID = $2 WHEN COALESCE($3, 0) > 0 THEN r.DivisionID = $3 ELSE true END)
+    AND (($4 AND r.IsOwner AND (r.IsCurrent OR $5)) OR ($6 AND r.IsOccupant AND r.IsCurrent) OR (COALESCE($18, false) AND r.Is3rdParty AND r.IsCurrent))
+    AND (COALESCE($16, '') = '' OR r.DistrictNumber = $16)
+  ORDER BY r.ClientName, r.LotNumber, r.DisplayName
+$$;
+
+-- "EXEC LoadEmailAlertRecipients2 ..." (the same arguments) -> the same recipients.
+CREATE OR REPLACE FUNCTION LoadEmailAlertRecipients2(GroupID integer, ClientID integer, DivisionID integer, Owners boolean, AllOwners boolean,
+  Occupants boolean, ClientContacts boolean, AllClientContacts boolean, ClientContactGroupID integer, ClientContactGroupName varchar, Vendors boolean,
+  ExpiredInsurance boolean, ExpiringInsurance boolean, ExpiringDays integer, ACHFilter integer, DistrictNumber varchar, UserID integer, ThirdParty boolean)
+RETURNS SETOF shell_RecipientRows
+LANGUAGE sql STABLE AS $$ SELECT * FROM LoadEmailAlertRecipients($1, $2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, $14, $15, $16, $17, $18) $$;
+
+-- "EXEC LoadSendLetterRecipients ..." (the same arguments) -> the recipients of a letter.
+CREATE OR REPLACE FUNCTION LoadSendLetterRecipients(GroupID integer, ClientID integer, DivisionID integer, Owners boolean, AllOwners boolean,
+  Occupants boolean, ClientContacts boolean, AllClientContacts boolean, ClientContactGroupID integer, ClientContactGroupName varchar, Vendors boolean,
+  ExpiredInsurance boolean, ExpiringInsurance boolean, ExpiringDays integer, ACHFilter integer, DistrictNumber varchar, UserID integer, ThirdParty boolean)
+RETURNS SETOF shell_RecipientRows
+LANGUAGE sql STABLE AS $$ SELECT * FROM LoadEmailAlertRecipients($1, $2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, $14, $15, $16, $17, $18) $$;

@@ -77,7 +77,7 @@ ALTER TABLE Payments ADD COLUMN IF NOT EXISTS PayeeName varchar(400);
 ALTER TABLE Payments ADD COLUMN IF NOT EXISTS PayeeType integer NOT NULL DEFAULT 0;
 ALTER TABLE Payments ADD COLUMN IF NOT EXISTS PayeeID integer NOT NULL DEFAULT 0;
 ALTER TABLE Payments ADD COLUMN IF NOT EXISTS PaymentType integer NOT NULL DEFAULT 0;
-ALTER TABLE Payments ADD COLUMN IF NOT EXISTS CheckNumber bigint NOT NULL DEFAULT 0;
+ALTER TABLE Payments ADD COLUMN IF NOT EXISTS CheckNumber varchar(20);
 ALTER TABLE Payments ADD COLUMN IF NOT EXISTS CheckNumberSeries integer NOT NULL DEFAULT 0;
 ALTER TABLE Payments ADD COLUMN IF NOT EXISTS Amount numeric(19,4) NOT NULL DEFAULT 0;
 ALTER TABLE Payments ADD COLUMN IF NOT EXISTS PaymentDate timestamp;
@@ -126,3 +126,118 @@ ALTER TABLE AppliedPaymentsAP ADD COLUMN IF NOT EXISTS GLTransactionID integer N
 ALTER TABLE AppliedPaymentsAP ADD COLUMN IF NOT EXISTS CreatedBy integer;
 ALTER TABLE AppliedPaymentsAP ADD COLUMN IF NOT EXISTS DateCreated timestamp DEFAULT LOCALTIMESTAMP;
 ALTER TABLE AppliedPaymentsAP ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+-- Vendors' contacts, 1099 adjustments and activity types (SaveVendorContact, SaveVendor1099,
+-- SaveVendorActivityType, InsertVendorToActivityType).
+CREATE TABLE IF NOT EXISTS VendorContacts (VContactID serial PRIMARY KEY);
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS VendorID integer NOT NULL DEFAULT 0;
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS Name varchar(100);
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS Title varchar(100);
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS Phone varchar(30);
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS Mobile varchar(30);
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS Fax varchar(30);
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS Email varchar(255);
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS UserID varchar(100);
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS Password varchar(100);
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS IsPrimary boolean NOT NULL DEFAULT false;
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS MaintenanceCompany boolean NOT NULL DEFAULT false;
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS HourlyRate numeric(19,4) NOT NULL DEFAULT 0;
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS CreatedBy integer;
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+CREATE TABLE IF NOT EXISTS Vendor1099 (ID serial PRIMARY KEY);
+ALTER TABLE Vendor1099 ADD COLUMN IF NOT EXISTS VendorID integer NOT NULL DEFAULT 0;
+ALTER TABLE Vendor1099 ADD COLUMN IF NOT EXISTS ClientID integer NOT NULL DEFAULT 0;
+ALTER TABLE Vendor1099 ADD COLUMN IF NOT EXISTS Amount numeric(19,4) NOT NULL DEFAULT 0;
+ALTER TABLE Vendor1099 ADD COLUMN IF NOT EXISTS PostingDate timestamp;
+ALTER TABLE Vendor1099 ADD COLUMN IF NOT EXISTS Description text;
+ALTER TABLE Vendor1099 ADD COLUMN IF NOT EXISTS CreatedBy integer;
+ALTER TABLE Vendor1099 ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+CREATE TABLE IF NOT EXISTS VendorActivityTypes (ActivityTypeID serial PRIMARY KEY);
+ALTER TABLE VendorActivityTypes ADD COLUMN IF NOT EXISTS ActivityType varchar(100);
+ALTER TABLE VendorActivityTypes ADD COLUMN IF NOT EXISTS CreatedBy integer;
+ALTER TABLE VendorActivityTypes ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+CREATE TABLE IF NOT EXISTS LinkVendorToActivityType (LinkID serial PRIMARY KEY);
+ALTER TABLE LinkVendorToActivityType ADD COLUMN IF NOT EXISTS VendorID integer NOT NULL DEFAULT 0;
+ALTER TABLE LinkVendorToActivityType ADD COLUMN IF NOT EXISTS ActivityTypeID integer NOT NULL DEFAULT 0;
+
+-- Vendor credits and what invoice lines they were applied to (SaveVendorCreditMemo, SaveVendorCreditApplication).
+CREATE TABLE IF NOT EXISTS VendorCreditMemos (VendorCreditID serial PRIMARY KEY);
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS ClientID integer NOT NULL DEFAULT 0;
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS PayeeType integer NOT NULL DEFAULT 0;
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS PayeeID integer NOT NULL DEFAULT 0;
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS Description text;
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS RefNumber varchar(50);
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS Amount numeric(19,4) NOT NULL DEFAULT 0;
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS PostToGLDate timestamp;
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS PostToGL boolean NOT NULL DEFAULT false;
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS EntryDate timestamp;
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS CreditGLAccountID integer NOT NULL DEFAULT 0;
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS DebitGLAccountID integer NOT NULL DEFAULT 0;
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS GLTransactionID integer NOT NULL DEFAULT 0;
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS CostCenterID integer NOT NULL DEFAULT 0;
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS Is1099Item boolean NOT NULL DEFAULT false;
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS VoidGLTransactionID integer NOT NULL DEFAULT 0;
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS CreatedBy integer;
+ALTER TABLE VendorCreditMemos ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+CREATE TABLE IF NOT EXISTS VendorCreditApplications (VendorCreditItemID serial PRIMARY KEY);
+ALTER TABLE VendorCreditApplications ADD COLUMN IF NOT EXISTS VendorCreditID integer NOT NULL DEFAULT 0;
+ALTER TABLE VendorCreditApplications ADD COLUMN IF NOT EXISTS InvoiceID integer NOT NULL DEFAULT 0;
+ALTER TABLE VendorCreditApplications ADD COLUMN IF NOT EXISTS InvoiceLineItemID integer NOT NULL DEFAULT 0;
+ALTER TABLE VendorCreditApplications ADD COLUMN IF NOT EXISTS AppliedAmount numeric(19,4) NOT NULL DEFAULT 0;
+ALTER TABLE VendorCreditApplications ADD COLUMN IF NOT EXISTS CreatedBy integer;
+ALTER TABLE VendorCreditApplications ADD COLUMN IF NOT EXISTS ModifiedBy integer;
+ALTER TABLE VendorCreditApplications ADD COLUMN IF NOT EXISTS LastModified timestamp;
+ALTER TABLE VendorCreditApplications ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+-- Central disbursing's settings (one row: the disbursing company on its checks) and the links of
+-- central disbursing payments to the association invoices they pay (SaveCDSettings, SaveCDPaymentLink).
+CREATE TABLE IF NOT EXISTS CDSettings (CDSettingID serial PRIMARY KEY);
+ALTER TABLE CDSettings ADD COLUMN IF NOT EXISTS CheckName varchar(100);
+ALTER TABLE CDSettings ADD COLUMN IF NOT EXISTS Address1 varchar(100);
+ALTER TABLE CDSettings ADD COLUMN IF NOT EXISTS Address2 varchar(100);
+ALTER TABLE CDSettings ADD COLUMN IF NOT EXISTS City varchar(50);
+ALTER TABLE CDSettings ADD COLUMN IF NOT EXISTS State varchar(20);
+ALTER TABLE CDSettings ADD COLUMN IF NOT EXISTS Zip varchar(20);
+ALTER TABLE CDSettings ADD COLUMN IF NOT EXISTS Country varchar(50);
+ALTER TABLE CDSettings ADD COLUMN IF NOT EXISTS UseDefaultCheckSettings boolean NOT NULL DEFAULT true;
+ALTER TABLE CDSettings ADD COLUMN IF NOT EXISTS CheckSettingID integer NOT NULL DEFAULT 0;
+ALTER TABLE CDSettings ADD COLUMN IF NOT EXISTS TaxIDNumber varchar(50);
+ALTER TABLE CDSettings ADD COLUMN IF NOT EXISTS StateTaxID varchar(50);
+ALTER TABLE CDSettings ADD COLUMN IF NOT EXISTS PhoneNumber varchar(30);
+ALTER TABLE CDSettings ADD COLUMN IF NOT EXISTS FirstSignerID integer NOT NULL DEFAULT 0;
+ALTER TABLE CDSettings ADD COLUMN IF NOT EXISTS SecondSignerID integer NOT NULL DEFAULT 0;
+ALTER TABLE CDSettings ADD COLUMN IF NOT EXISTS ModifiedBy integer;
+
+CREATE TABLE IF NOT EXISTS CDPaymentLinks (ID serial PRIMARY KEY);
+ALTER TABLE CDPaymentLinks ADD COLUMN IF NOT EXISTS CDPaymentID integer NOT NULL DEFAULT 0;
+ALTER TABLE CDPaymentLinks ADD COLUMN IF NOT EXISTS OriginalPaymentID integer NOT NULL DEFAULT 0;
+ALTER TABLE CDPaymentLinks ADD COLUMN IF NOT EXISTS CDInvoiceID integer NOT NULL DEFAULT 0;
+ALTER TABLE CDPaymentLinks ADD COLUMN IF NOT EXISTS CreatedBy integer;
+ALTER TABLE CDPaymentLinks ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+-- A vendor's (or other payee's) account number at an association (SaveCDVendorLinks).
+ALTER TABLE VendorAssignments ADD COLUMN IF NOT EXISTS OtherPayeeID integer NOT NULL DEFAULT 0;
+-- The payment log (WriteLog) and the association's default AP account (SaveDefaultAPAccount).
+CREATE TABLE IF NOT EXISTS APLog (LogID serial PRIMARY KEY);
+ALTER TABLE APLog ADD COLUMN IF NOT EXISTS RefType integer NOT NULL DEFAULT 0;
+ALTER TABLE APLog ADD COLUMN IF NOT EXISTS RefID integer NOT NULL DEFAULT 0;
+ALTER TABLE APLog ADD COLUMN IF NOT EXISTS Action varchar(100);
+ALTER TABLE APLog ADD COLUMN IF NOT EXISTS UserID integer;
+ALTER TABLE APLog ADD COLUMN IF NOT EXISTS Description text;
+ALTER TABLE APLog ADD COLUMN IF NOT EXISTS LogDate timestamp DEFAULT LOCALTIMESTAMP;
+-- Check images of a payment's pages (CreatePaymentImage, GetCheckImages).
+CREATE TABLE IF NOT EXISTS PaymentImages (PaymentImageID serial PRIMARY KEY);
+ALTER TABLE PaymentImages ADD COLUMN IF NOT EXISTS PaymentID integer NOT NULL DEFAULT 0;
+ALTER TABLE PaymentImages ADD COLUMN IF NOT EXISTS PageNumber integer NOT NULL DEFAULT 0;
+ALTER TABLE PaymentImages ADD COLUMN IF NOT EXISTS IsVoid boolean NOT NULL DEFAULT false;
+ALTER TABLE PaymentImages ADD COLUMN IF NOT EXISTS Image bytea;
+ALTER TABLE PaymentImages ADD COLUMN IF NOT EXISTS DateCreated timestamp DEFAULT LOCALTIMESTAMP;
+-- Note categories of a note type (LoadNoteCategories, SaveNoteCategory).
+CREATE TABLE IF NOT EXISTS NoteCategories (CategoryID serial PRIMARY KEY);
+ALTER TABLE NoteCategories ADD COLUMN IF NOT EXISTS NoteType integer NOT NULL DEFAULT 0;
+ALTER TABLE NoteCategories ADD COLUMN IF NOT EXISTS CategoryName varchar(100);
+ALTER TABLE NoteCategories ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;

@@ -44,11 +44,23 @@ namespace System.Data.OleDb
 
         public override void ChangeDatabase(string database) => _cn.ChangeDatabase(database);
 
-        /// <summary>A command with output parameters (a stored procedure filling a DataSet) has its
+        /// <summary>A procedure that fills several tables (a stored procedure with several result
+        /// sets) hands back one row per table: the name of a cursor (declared WITH HOLD) over its
+        /// rows; the reader then gives those cursors' rows as its result sets, in that order.
+        /// A command with output parameters (a stored procedure filling a DataSet) has its
         /// rows read ahead, so that the outputs are set from the first row as the fill begins.</summary>
         public override DbDataReader ExecuteReader(OleDbCommand command, CommandBehavior behavior)
         {
-            var r = Build(command, out var outputs).ExecuteReader(behavior & ~(CommandBehavior.CloseConnection | CommandBehavior.SequentialAccess));
+            var cmd = Build(command, out var outputs);
+            behavior &= ~(CommandBehavior.CloseConnection | CommandBehavior.SequentialAccess);
+            var r = cmd.ExecuteReader(behavior);
+            if (r.FieldCount == 1 && r.GetDataTypeName(0) == "refcursor")
+            {
+                var cursors = new List<string>();
+                using (r) while (r.Read()) cursors.Add("FETCH ALL FROM \"" + r.GetString(0).Replace("\"", "\"\"") + "\"");
+                if (cursors.Count == 0) cursors.Add("SELECT NULL WHERE false");
+                r = new NpgsqlCommand(string.Join("; ", cursors), _cn) { Transaction = cmd.Transaction }.ExecuteReader(behavior);
+            }
             if (outputs.Count == 0) return r;
             var tables = new List<DataTable>();
             using (r)

@@ -6,7 +6,7 @@
 //   [Name] -> "name" (the schema's names are unquoted, so lower case); N'x' -> 'x'; dbo.X -> X;
 //   WITH (NOLOCK) and (NOLOCK) -> dropped; GETDATE() -> LOCALTIMESTAMP; GETUTCDATE() -> UTC time;
 //   ISNULL(a, b) -> tsql_isnull(a, b) (db/schema.sql; COALESCE that also takes a bit and 1/0);
-//   LEN( -> length(; @@IDENTITY and SCOPE_IDENTITY() -> lastval(); CONVERT(type, x[, style]) ->
+//   LEN( -> length(; SET XACT_ABORT/NOCOUNT ON|OFF -> dropped; @@IDENTITY and SCOPE_IDENTITY() -> lastval(); CONVERT(type, x[, style]) ->
 //   CAST(x AS type) (a date style to text through to_char); SELECT [DISTINCT] TOP n ... -> SELECT ... LIMIT n;
 //   EXEC name a, @p = b -> SELECT * FROM name(a, p => b), also a text that starts with a bare
 //   procedure name. A procedure that the database does not hold fails the call as SQL Server does
@@ -24,8 +24,8 @@ namespace System.Data.OleDb
 
         private sealed class Tok
         {
-            public K Kind; public string Text;
-            public Tok(K kind, string text) { Kind = kind; Text = text; }
+            public K Kind; public string Text, Written;
+            public Tok(K kind, string text) { Kind = kind; Text = Written = text; }
             public bool Is(string word) => Kind == K.Word && string.Equals(Text, word, StringComparison.OrdinalIgnoreCase);
             public bool IsSym(string s) => Kind == K.Sym && Text == s;
             public override string ToString() => Text;
@@ -130,7 +130,7 @@ namespace System.Data.OleDb
                     i++;
                     var sb = new StringBuilder();
                     while (i < s.Length) { if (s[i] == close) { if (At(s, i + 1, close)) { sb.Append(close); i += 2; } else { i++; break; } } else sb.Append(s[i++]); }
-                    list.Add(new Tok(K.QIdent, "\"" + sb.ToString().Replace("\"", "\"\"").ToLowerInvariant() + "\""));
+                    list.Add(new Tok(K.QIdent, "\"" + sb.ToString().Replace("\"", "\"\"").ToLowerInvariant() + "\"") { Written = s.Substring(start, i - start) });
                     continue;
                 }
                 if (c == '@' || char.IsLetter(c) || c == '_' || c == '#')
@@ -201,6 +201,10 @@ namespace System.Data.OleDb
                 else if (x.Kind == K.Var && x.Text.Equals("@@IDENTITY", StringComparison.OrdinalIgnoreCase)) t[i] = new Tok(K.Word, "lastval()");
                 else if (Call(t, i, "ISNULL")) t[i] = new Tok(K.Word, "tsql_isnull");
                 else if (Call(t, i, "LEN")) t[i] = new Tok(K.Word, "length");
+                else if (x.Is("SET") && n < t.Count && (t[n].Is("XACT_ABORT") || t[n].Is("NOCOUNT")) && Next(t, n + 1) < t.Count && (t[Next(t, n + 1)].Is("ON") || t[Next(t, n + 1)].Is("OFF")))
+                {
+                    t.RemoveRange(i, Next(t, n + 1) - i + 1); i--;
+                }
             }
         }
 
@@ -324,7 +328,7 @@ namespace System.Data.OleDb
                 int nameEnd = n;
                 while (Next(t, nameEnd + 1) < t.Count && t[Next(t, nameEnd + 1)].IsSym(".") && Next(t, Next(t, nameEnd + 1) + 1) < t.Count)
                     nameEnd = Next(t, Next(t, nameEnd + 1) + 1);
-                var written = string.Concat(t.Skip(n).Take(nameEnd - n + 1).Select(y => y.Text));
+                var written = string.Concat(t.Skip(n).Take(nameEnd - n + 1).Select(y => y.Written));
                 var name = ProcedureName(written);
                 if (!procedureExists(name)) throw NotFound(written);
 
