@@ -2921,3 +2921,162 @@ CREATE OR REPLACE FUNCTION DeleteBankBatch(p_ID integer, p_UserID integer) RETUR
 LANGUAGE sql AS $$
   DELETE FROM BankBatches WHERE BankBatchID = $1
 $$;
+
+-- ===== The remaining saves =====
+
+-- LockboxRecord: "SaveLockboxRecord" (@NewID out) adds or changes a row of LockboxRecords.
+CREATE OR REPLACE FUNCTION SaveLockboxRecord(p_RecordID integer, p_BatchID integer, p_BankBatchID integer, p_ParentID bigint, p_UnitAccountID integer, p_ItemAmount numeric, p_PostingDate timestamp, p_Description text, p_RefNumber varchar, p_PostingCodeID integer, p_ARTransactionID integer, p_Matched boolean, p_Posted boolean, p_DoNotProcess boolean, p_Source integer, p_ExtraData text, p_ExternalID bigint, p_BankPrimaryKey bigint, p_BankDataType integer, p_BankDataSource varchar, p_MatchType varchar, p_BankAccountNumber bigint, p_ErrorMessage text, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_RecordID, 0) > 0 THEN
+    UPDATE LockboxRecords SET BatchID = p_BatchID, BankBatchID = p_BankBatchID, ParentID = p_ParentID, UnitAccountID = p_UnitAccountID, ItemAmount = p_ItemAmount, PostingDate = p_PostingDate, Description = p_Description, RefNumber = p_RefNumber, PostingCodeID = p_PostingCodeID, ARTransactionID = p_ARTransactionID, Matched = p_Matched, Posted = p_Posted, DoNotProcess = p_DoNotProcess, Source = p_Source, ExtraData = p_ExtraData, ExternalID = p_ExternalID, BankPrimaryKey = p_BankPrimaryKey, BankDataType = p_BankDataType, BankDataSource = p_BankDataSource, MatchType = p_MatchType, BankAccountNumber = p_BankAccountNumber, ErrorMessage = p_ErrorMessage WHERE RecordID = p_RecordID;
+    NewID := p_RecordID;
+  ELSE
+    INSERT INTO LockboxRecords (BatchID, BankBatchID, ParentID, UnitAccountID, ItemAmount, PostingDate, Description, RefNumber, PostingCodeID, ARTransactionID, Matched, Posted, DoNotProcess, Source, ExtraData, ExternalID, BankPrimaryKey, BankDataType, BankDataSource, MatchType, BankAccountNumber, ErrorMessage)
+    VALUES (p_BatchID, p_BankBatchID, p_ParentID, p_UnitAccountID, p_ItemAmount, p_PostingDate, p_Description, p_RefNumber, p_PostingCodeID, p_ARTransactionID, p_Matched, p_Posted, p_DoNotProcess, p_Source, p_ExtraData, p_ExternalID, p_BankPrimaryKey, p_BankDataType, p_BankDataSource, p_MatchType, p_BankAccountNumber, p_ErrorMessage) RETURNING RecordID INTO NewID;
+  END IF;
+END $$;
+
+-- EmailAlertsXXX: "SaveEmailAlert" (@NewID out) adds or changes a row of EmailAlerts.
+CREATE OR REPLACE FUNCTION SaveEmailAlert(p_AlertID integer, p_Sender varchar, p_DisplayName varchar, p_ReplyTo varchar, p_Priority integer, p_ReturnReceipt boolean, p_Subject varchar, p_Body text, p_ToSuccess text, p_ToFailed text, p_SMTPServer varchar, p_AuthorName varchar, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_AlertID, 0) > 0 THEN
+    UPDATE EmailAlerts SET Sender = p_Sender, DisplayName = p_DisplayName, ReplyTo = p_ReplyTo, Priority = p_Priority, ReturnReceipt = p_ReturnReceipt, Subject = p_Subject, Body = p_Body, ToSuccess = p_ToSuccess, ToFailed = p_ToFailed, SMTPServer = p_SMTPServer, AuthorName = p_AuthorName WHERE AlertID = p_AlertID;
+    NewID := p_AlertID;
+  ELSE
+    INSERT INTO EmailAlerts (Sender, DisplayName, ReplyTo, Priority, ReturnReceipt, Subject, Body, ToSuccess, ToFailed, SMTPServer, AuthorName)
+    VALUES (p_Sender, p_DisplayName, p_ReplyTo, p_Priority, p_ReturnReceipt, p_Subject, p_Body, p_ToSuccess, p_ToFailed, p_SMTPServer, p_AuthorName) RETURNING AlertID INTO NewID;
+  END IF;
+END $$;
+
+-- CheckSetting: "SaveCheckSetting" (@NewID out) adds or changes a row of CheckSettings.
+CREATE OR REPLACE FUNCTION SaveCheckSetting(p_CheckSettingID integer, p_Name varchar, p_IsDefault boolean, p_Position integer, p_Dimensions integer, p_Logo boolean, p_ClientName boolean, p_Phone boolean, p_UpperSigLine boolean, p_LowerSigLine boolean, p_UpperSig boolean, p_LowerSig boolean, p_Center boolean, p_MICRAmount boolean, p_Memo boolean, p_Address boolean, p_ClientNameFontName varchar, p_ClientNameFontStyle integer, p_ClientPhoneFontName varchar, p_ClientPhoneFontStyle integer, p_ClientAddressFontName varchar, p_ClientAddressFontStyle integer, p_CheckNumberFontName varchar, p_CheckNumberFontStyle integer, p_DateFontName varchar, p_DateFontStyle integer, p_AddresseeFontName varchar, p_AddresseeFontStyle integer, p_AmountFontName varchar, p_AmountFontStyle integer, p_AmountTextFontName varchar, p_AmountTextFontStyle integer, p_MailingAddressFontName varchar, p_MailingAddressFontStyle integer, p_MemoFontName varchar, p_MemoFontStyle integer, p_PayeeUpperCase boolean, p_HeaderFontName varchar, p_HeaderFontStyle integer, p_RowsFontName varchar, p_RowsFontStyle integer, p_Headers text, p_Rows text, p_dy integer, p_UsePrePrintedCheckStock boolean, p_ReturnAddressLeft integer, p_ReturnAddressTop integer, p_UserID integer, p_AddresseeUpDown integer, p_AddresseeLeftRight integer, p_WrittenAmountUpDown integer, p_WrittenAmountLeftRight integer, p_VoidCheckAFter boolean, p_VoidCheckAfterText varchar, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_CheckSettingID, 0) > 0 THEN
+    UPDATE CheckSettings SET Name = p_Name, IsDefault = p_IsDefault, Position = p_Position, Dimensions = p_Dimensions, Logo = p_Logo, ClientName = p_ClientName, Phone = p_Phone, UpperSigLine = p_UpperSigLine, LowerSigLine = p_LowerSigLine, UpperSig = p_UpperSig, LowerSig = p_LowerSig, Center = p_Center, MICRAmount = p_MICRAmount, Memo = p_Memo, Address = p_Address, ClientNameFontName = p_ClientNameFontName, ClientNameFontStyle = p_ClientNameFontStyle, ClientPhoneFontName = p_ClientPhoneFontName, ClientPhoneFontStyle = p_ClientPhoneFontStyle, ClientAddressFontName = p_ClientAddressFontName, ClientAddressFontStyle = p_ClientAddressFontStyle, CheckNumberFontName = p_CheckNumberFontName, CheckNumberFontStyle = p_CheckNumberFontStyle, DateFontName = p_DateFontName, DateFontStyle = p_DateFontStyle, AddresseeFontName = p_AddresseeFontName, AddresseeFontStyle = p_AddresseeFontStyle, AmountFontName = p_AmountFontName, AmountFontStyle = p_AmountFontStyle, AmountTextFontName = p_AmountTextFontName, AmountTextFontStyle = p_AmountTextFontStyle, MailingAddressFontName = p_MailingAddressFontName, MailingAddressFontStyle = p_MailingAddressFontStyle, MemoFontName = p_MemoFontName, MemoFontStyle = p_MemoFontStyle, PayeeUpperCase = p_PayeeUpperCase, HeaderFontName = p_HeaderFontName, HeaderFontStyle = p_HeaderFontStyle, RowsFontName = p_RowsFontName, RowsFontStyle = p_RowsFontStyle, Headers = p_Headers, Rows = p_Rows, dy = p_dy, UsePrePrintedCheckStock = p_UsePrePrintedCheckStock, ReturnAddressLeft = p_ReturnAddressLeft, ReturnAddressTop = p_ReturnAddressTop, AddresseeUpDown = p_AddresseeUpDown, AddresseeLeftRight = p_AddresseeLeftRight, WrittenAmountUpDown = p_WrittenAmountUpDown, WrittenAmountLeftRight = p_WrittenAmountLeftRight, VoidCheckAFter = p_VoidCheckAFter, VoidCheckAfterText = p_VoidCheckAfterText WHERE CheckSettingID = p_CheckSettingID;
+    NewID := p_CheckSettingID;
+  ELSE
+    INSERT INTO CheckSettings (Name, IsDefault, Position, Dimensions, Logo, ClientName, Phone, UpperSigLine, LowerSigLine, UpperSig, LowerSig, Center, MICRAmount, Memo, Address, ClientNameFontName, ClientNameFontStyle, ClientPhoneFontName, ClientPhoneFontStyle, ClientAddressFontName, ClientAddressFontStyle, CheckNumberFontName, CheckNumberFontStyle, DateFontName, DateFontStyle, AddresseeFontName, AddresseeFontStyle, AmountFontName, AmountFontStyle, AmountTextFontName, AmountTextFontStyle, MailingAddressFontName, MailingAddressFontStyle, MemoFontName, MemoFontStyle, PayeeUpperCase, HeaderFontName, HeaderFontStyle, RowsFontName, RowsFontStyle, Headers, Rows, dy, UsePrePrintedCheckStock, ReturnAddressLeft, ReturnAddressTop, AddresseeUpDown, AddresseeLeftRight, WrittenAmountUpDown, WrittenAmountLeftRight, VoidCheckAFter, VoidCheckAfterText)
+    VALUES (p_Name, p_IsDefault, p_Position, p_Dimensions, p_Logo, p_ClientName, p_Phone, p_UpperSigLine, p_LowerSigLine, p_UpperSig, p_LowerSig, p_Center, p_MICRAmount, p_Memo, p_Address, p_ClientNameFontName, p_ClientNameFontStyle, p_ClientPhoneFontName, p_ClientPhoneFontStyle, p_ClientAddressFontName, p_ClientAddressFontStyle, p_CheckNumberFontName, p_CheckNumberFontStyle, p_DateFontName, p_DateFontStyle, p_AddresseeFontName, p_AddresseeFontStyle, p_AmountFontName, p_AmountFontStyle, p_AmountTextFontName, p_AmountTextFontStyle, p_MailingAddressFontName, p_MailingAddressFontStyle, p_MemoFontName, p_MemoFontStyle, p_PayeeUpperCase, p_HeaderFontName, p_HeaderFontStyle, p_RowsFontName, p_RowsFontStyle, p_Headers, p_Rows, p_dy, p_UsePrePrintedCheckStock, p_ReturnAddressLeft, p_ReturnAddressTop, p_AddresseeUpDown, p_AddresseeLeftRight, p_WrittenAmountUpDown, p_WrittenAmountLeftRight, p_VoidCheckAFter, p_VoidCheckAfterText) RETURNING CheckSettingID INTO NewID;
+  END IF;
+END $$;
+
+-- CFType: "SaveClientCustomField" (@NewID out) adds or changes a row of CFTypes.
+CREATE OR REPLACE FUNCTION SaveClientCustomField(p_ID integer, p_CFDisplayName text, p_CFTemplateCode varchar, p_CFDataType integer, p_CFSearchCategoryID integer, p_CFLinkID integer, p_ClientID integer, p_CFTargetRefTypeID integer, p_IsDeleted boolean, p_FSI boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_ID, 0) > 0 THEN
+    UPDATE CFTypes SET CFDisplayName = p_CFDisplayName, CFTemplateCode = p_CFTemplateCode, CFDataType = p_CFDataType, CFSearchCategoryID = p_CFSearchCategoryID, CFLinkID = p_CFLinkID, ClientID = p_ClientID, CFTargetRefTypeID = p_CFTargetRefTypeID, IsDeleted = p_IsDeleted, FSI = p_FSI WHERE ID = p_ID;
+    NewID := p_ID;
+  ELSE
+    INSERT INTO CFTypes (CFDisplayName, CFTemplateCode, CFDataType, CFSearchCategoryID, CFLinkID, ClientID, CFTargetRefTypeID, IsDeleted, FSI)
+    VALUES (p_CFDisplayName, p_CFTemplateCode, p_CFDataType, p_CFSearchCategoryID, p_CFLinkID, p_ClientID, p_CFTargetRefTypeID, p_IsDeleted, p_FSI) RETURNING ID INTO NewID;
+  END IF;
+END $$;
+
+-- DelinquencyFeeOverride: "SaveDelinquencyStageFeeOverride" (@NewID out) adds or changes a row of DelinquencyStageFeeOverrides
+-- (its Percentage flag kept as 1/0 in that table's numeric column).
+CREATE OR REPLACE FUNCTION SaveDelinquencyStageFeeOverride(p_OverrideID integer, p_ClientID integer, p_FeeID integer, p_Amount numeric, p_Percentage boolean, p_PercentageAmount numeric, p_Included boolean, p_IsDeleted boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_OverrideID, 0) > 0 THEN
+    UPDATE DelinquencyStageFeeOverrides SET ClientID = p_ClientID, FeeID = p_FeeID, Amount = p_Amount, Percentage = p_Percentage::integer, PercentageAmount = p_PercentageAmount, Included = p_Included, IsDeleted = p_IsDeleted WHERE OverrideID = p_OverrideID;
+    NewID := p_OverrideID;
+  ELSE
+    INSERT INTO DelinquencyStageFeeOverrides (ClientID, FeeID, Amount, Percentage, PercentageAmount, Included, IsDeleted)
+    VALUES (p_ClientID, p_FeeID, p_Amount, p_Percentage::integer, p_PercentageAmount, p_Included, p_IsDeleted) RETURNING OverrideID INTO NewID;
+  END IF;
+END $$;
+
+-- BillingRecord: "SaveBillingRecord" (@NewID out) adds or changes a row of BillingRecords.
+CREATE OR REPLACE FUNCTION SaveBillingRecord(p_BillingRecordID integer, p_ClientID integer, p_Name varchar, p_PostingCodeID integer, p_Description text, p_Amount numeric, p_CalcType integer, p_PostingDay integer, p_Frequency integer, p_StartDate timestamp, p_EndDate timestamp, p_ACH boolean, p_CostCenterID integer, p_BilledItemType integer, p_RecordNumber integer, p_AppendFrequency integer, p_AssetTypeID integer, p_TacctID integer, p_RegularAssessment boolean, p_SpecialAssessment boolean, p_Rounding integer, p_RentalBRType integer, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_BillingRecordID, 0) > 0 THEN
+    UPDATE BillingRecords SET ClientID = p_ClientID, Name = p_Name, PostingCodeID = p_PostingCodeID, Description = p_Description, Amount = p_Amount, CalcType = p_CalcType, PostingDay = p_PostingDay, Frequency = p_Frequency, StartDate = p_StartDate, EndDate = p_EndDate, ACH = p_ACH, CostCenterID = p_CostCenterID, BilledItemType = p_BilledItemType, RecordNumber = p_RecordNumber, AppendFrequency = p_AppendFrequency, AssetTypeID = p_AssetTypeID, TacctID = p_TacctID, RegularAssessment = p_RegularAssessment, SpecialAssessment = p_SpecialAssessment, Rounding = p_Rounding, RentalBRType = p_RentalBRType WHERE BillingRecordID = p_BillingRecordID;
+    NewID := p_BillingRecordID;
+  ELSE
+    INSERT INTO BillingRecords (ClientID, Name, PostingCodeID, Description, Amount, CalcType, PostingDay, Frequency, StartDate, EndDate, ACH, CostCenterID, BilledItemType, RecordNumber, AppendFrequency, AssetTypeID, TacctID, RegularAssessment, SpecialAssessment, Rounding, RentalBRType)
+    VALUES (p_ClientID, p_Name, p_PostingCodeID, p_Description, p_Amount, p_CalcType, p_PostingDay, p_Frequency, p_StartDate, p_EndDate, p_ACH, p_CostCenterID, p_BilledItemType, p_RecordNumber, p_AppendFrequency, p_AssetTypeID, p_TacctID, p_RegularAssessment, p_SpecialAssessment, p_Rounding, p_RentalBRType) RETURNING BillingRecordID INTO NewID;
+  END IF;
+END $$;
+
+-- MaintenanceCompanyInvoice: "SaveMaintenanceCompanyInvoice" (@NewID out) adds or changes a row of MaintenanceCompanyInvoices.
+CREATE OR REPLACE FUNCTION SaveMaintenanceCompanyInvoice(p_MCInvoiceID integer, p_ClientID integer, p_CaliberInvoiceID integer, p_ProblemID integer, p_InvoiceNumber varchar, p_InvoiceDate timestamp, p_Amount numeric, p_DueDate timestamp, p_Description text, p_EmployeeID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_MCInvoiceID, 0) > 0 THEN
+    UPDATE MaintenanceCompanyInvoices SET ClientID = p_ClientID, CaliberInvoiceID = p_CaliberInvoiceID, ProblemID = p_ProblemID, InvoiceNumber = p_InvoiceNumber, InvoiceDate = p_InvoiceDate, Amount = p_Amount, DueDate = p_DueDate, Description = p_Description, EmployeeID = p_EmployeeID WHERE MCInvoiceID = p_MCInvoiceID;
+    NewID := p_MCInvoiceID;
+  ELSE
+    INSERT INTO MaintenanceCompanyInvoices (ClientID, CaliberInvoiceID, ProblemID, InvoiceNumber, InvoiceDate, Amount, DueDate, Description, EmployeeID)
+    VALUES (p_ClientID, p_CaliberInvoiceID, p_ProblemID, p_InvoiceNumber, p_InvoiceDate, p_Amount, p_DueDate, p_Description, p_EmployeeID) RETURNING MCInvoiceID INTO NewID;
+  END IF;
+END $$;
+
+-- MaintenanceCompanyInvoiceLineItem: "SaveMaintenanceCompanyInvoiceLineItem" (@NewID out) adds or changes a row of MaintenanceCompanyInvoiceLineItems.
+CREATE OR REPLACE FUNCTION SaveMaintenanceCompanyInvoiceLineItem(p_MCLineItemID integer, p_MCInvoiceID integer, p_CaliberLineItemID integer, p_CategoryID integer, p_Code varchar, p_Amount numeric, p_AmountPer numeric, p_Quanity numeric, p_Description text, p_TaxAmount numeric, p_Type integer, p_EmployeeID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_MCLineItemID, 0) > 0 THEN
+    UPDATE MaintenanceCompanyInvoiceLineItems SET MCInvoiceID = p_MCInvoiceID, CaliberLineItemID = p_CaliberLineItemID, CategoryID = p_CategoryID, Code = p_Code, Amount = p_Amount, AmountPer = p_AmountPer, Quanity = p_Quanity, Description = p_Description, TaxAmount = p_TaxAmount, Type = p_Type, EmployeeID = p_EmployeeID WHERE MCLineItemID = p_MCLineItemID;
+    NewID := p_MCLineItemID;
+  ELSE
+    INSERT INTO MaintenanceCompanyInvoiceLineItems (MCInvoiceID, CaliberLineItemID, CategoryID, Code, Amount, AmountPer, Quanity, Description, TaxAmount, Type, EmployeeID)
+    VALUES (p_MCInvoiceID, p_CaliberLineItemID, p_CategoryID, p_Code, p_Amount, p_AmountPer, p_Quanity, p_Description, p_TaxAmount, p_Type, p_EmployeeID) RETURNING MCLineItemID INTO NewID;
+  END IF;
+END $$;
+
+-- TaxType: "SaveMaintenanceLocation" (@NewID out) adds or changes a row of MaintenanceLocations.
+CREATE OR REPLACE FUNCTION SaveMaintenanceLocation(p_MLocID integer, p_Location varchar, p_SalesTax numeric, p_EmployeeID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_MLocID, 0) > 0 THEN
+    UPDATE MaintenanceLocations SET Location = p_Location, SalesTax = p_SalesTax WHERE MLocID = p_MLocID;
+    NewID := p_MLocID;
+  ELSE
+    INSERT INTO MaintenanceLocations (Location, SalesTax)
+    VALUES (p_Location, p_SalesTax) RETURNING MLocID INTO NewID;
+  END IF;
+END $$;
+
+-- WebComm: "SaveWebComm" (@NewID out) adds or changes a row of WebComms.
+CREATE OR REPLACE FUNCTION SaveWebComm(p_WebCommID integer, p_ClientID integer, p_ItemType integer, p_LinkText text, p_SubjectLine text, p_Emails text, p_DisplayOrder integer, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_WebCommID, 0) > 0 THEN
+    UPDATE WebComms SET ClientID = p_ClientID, ItemType = p_ItemType, LinkText = p_LinkText, SubjectLine = p_SubjectLine, Emails = p_Emails, DisplayOrder = p_DisplayOrder WHERE WebCommID = p_WebCommID;
+    NewID := p_WebCommID;
+  ELSE
+    INSERT INTO WebComms (ClientID, ItemType, LinkText, SubjectLine, Emails, DisplayOrder)
+    VALUES (p_ClientID, p_ItemType, p_LinkText, p_SubjectLine, p_Emails, p_DisplayOrder) RETURNING WebCommID INTO NewID;
+  END IF;
+END $$;
+
+-- Division: "SaveDivision" (@NewID out) adds or changes a row of Divisions.
+CREATE OR REPLACE FUNCTION SaveDivision(p_DivisionID integer, p_Name varchar, p_ParentID integer, p_DivisionType integer, p_MainModule integer, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_DivisionID, 0) > 0 THEN
+    UPDATE Divisions SET Name = p_Name, ParentID = p_ParentID, DivisionType = p_DivisionType, MainModule = p_MainModule WHERE DivisionID = p_DivisionID;
+    NewID := p_DivisionID;
+  ELSE
+    INSERT INTO Divisions (Name, ParentID, DivisionType, MainModule)
+    VALUES (p_Name, p_ParentID, p_DivisionType, p_MainModule) RETURNING DivisionID INTO NewID;
+  END IF;
+END $$;
+
+-- BankBatch: "SaveBankBatch" (@NewID out) adds or changes a row of BankBatches.
+CREATE OR REPLACE FUNCTION SaveBankBatch(p_ID integer, p_BankBatchID integer, p_BatchDate timestamp, p_BankID integer, p_Success boolean, p_AttributeDataCount integer, p_TransactionCount integer, p_LockboxCheckCount integer, p_CheckCount integer, p_PaymentCount integer, p_StatementCount integer, p_LockboxSuccess boolean, p_TransactionSuccess boolean, p_StatementAlertSent boolean, p_Source integer, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_ID, 0) > 0 THEN
+    UPDATE BankBatches SET BatchDate = p_BatchDate, BankID = p_BankID, Success = p_Success, AttributeDataCount = p_AttributeDataCount, TransactionCount = p_TransactionCount, LockboxCheckCount = p_LockboxCheckCount, CheckCount = p_CheckCount, PaymentCount = p_PaymentCount, StatementCount = p_StatementCount, LockboxSuccess = p_LockboxSuccess, TransactionSuccess = p_TransactionSuccess, StatementAlertSent = p_StatementAlertSent, Source = p_Source WHERE BankBatchID = p_ID;
+    NewID := p_ID;
+  ELSE
+    INSERT INTO BankBatches (BatchDate, BankID, Success, AttributeDataCount, TransactionCount, LockboxCheckCount, CheckCount, PaymentCount, StatementCount, LockboxSuccess, TransactionSuccess, StatementAlertSent, Source)
+    VALUES (p_BatchDate, p_BankID, p_Success, p_AttributeDataCount, p_TransactionCount, p_LockboxCheckCount, p_CheckCount, p_PaymentCount, p_StatementCount, p_LockboxSuccess, p_TransactionSuccess, p_StatementAlertSent, p_Source) RETURNING BankBatchID INTO NewID;
+  END IF;
+END $$;
