@@ -3080,3 +3080,56 @@ BEGIN
     VALUES (p_BatchDate, p_BankID, p_Success, p_AttributeDataCount, p_TransactionCount, p_LockboxCheckCount, p_CheckCount, p_PaymentCount, p_StatementCount, p_LockboxSuccess, p_TransactionSuccess, p_StatementAlertSent, p_Source) RETURNING BankBatchID INTO NewID;
   END IF;
 END $$;
+
+-- ===== Lockbox records, web links, deposit contributors, directory opt-outs =====
+
+-- CommonFunctions.GetLockboxRecord: "LoadLockboxRecordByRecordID" (@in_RecordID).
+CREATE OR REPLACE FUNCTION LoadLockboxRecordByRecordID(p_RecordID integer) RETURNS SETOF LockboxRecords
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM LockboxRecords r WHERE r.RecordID = $1
+$$;
+
+-- CommonFunctions: "LoadLockboxRecordByExternalID" (@in_ExternalID) -> the records the bank's ID names.
+CREATE OR REPLACE FUNCTION LoadLockboxRecordByExternalID(p_ExternalID integer) RETURNS SETOF LockboxRecords
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM LockboxRecords r WHERE r.ExternalID = $1 AND NOT r.IsDeleted ORDER BY r.RecordID
+$$;
+
+-- CommonFunctions: "LoadLockboxRecordByAllianceTransactionID" (@in_TransactionID) -> the record the bank's
+-- transaction key names.
+CREATE OR REPLACE FUNCTION LoadLockboxRecordByAllianceTransactionID(p_TransactionID integer) RETURNS SETOF LockboxRecords
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM LockboxRecords r WHERE r.BankPrimaryKey = $1 AND NOT r.IsDeleted ORDER BY r.RecordID
+$$;
+
+-- ClientWebSetting: "EXEC LoadWebComms <ClientID>, <UserType>" -> the client's web links for the user type.
+CREATE OR REPLACE FUNCTION LoadWebComms(p_ClientID integer, p_UserType integer) RETURNS SETOF WebComms
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM WebComms w WHERE w.ClientID = $1 AND w.ItemType = $2 AND NOT w.IsDeleted ORDER BY w.DisplayOrder, w.WebCommID
+$$;
+
+-- WebComm.SaveDisplayOrder: "SaveWebCommDO" (@WebCommID, @DisplayOrder).
+CREATE OR REPLACE FUNCTION SaveWebCommDO(p_WebCommID integer, p_DisplayOrder integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE WebComms SET DisplayOrder = $2 WHERE WebCommID = $1
+$$;
+
+-- DepositContributor.Save: "EXEC SaveDepositContributor <DCID>, <DepositID>, <EmployeeID>".
+CREATE OR REPLACE FUNCTION SaveDepositContributor(p_DCID integer, p_DepositID integer, p_EmployeeID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE DepositContributors SET DepositID = $2, EmployeeID = $3 WHERE DCID = $1 AND coalesce($1, 0) > 0;
+  INSERT INTO DepositContributors (DepositID, EmployeeID) SELECT $2, $3
+  WHERE coalesce($1, 0) <= 0 AND NOT EXISTS (SELECT 1 FROM DepositContributors d WHERE d.DepositID = $2 AND d.EmployeeID = $3);
+$$;
+
+-- DirectoryOptOutXXX.Delete: "DeleteDirectoryOptOut" (@ID, @RefType, @RefID, @ContactGroupID, @ColumnName,
+-- @OptOutEntirely; @NewID out) removes the opt-out.
+CREATE OR REPLACE FUNCTION DeleteDirectoryOptOut(p_ID integer, p_RefType integer, p_RefID integer, p_ContactGroupID integer, p_ColumnName varchar,
+  p_OptOutEntirely boolean, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE DirectoryOptOuts SET IsDeleted = true
+  WHERE (ID = p_ID AND coalesce(p_ID, 0) > 0)
+     OR (coalesce(p_ID, 0) <= 0 AND RefType = p_RefType AND RefID = p_RefID AND ContactGroupID = p_ContactGroupID AND coalesce(ColumnName, '') = coalesce(p_ColumnName, ''));
+  NewID := p_ID;
+END $$;

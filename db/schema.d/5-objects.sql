@@ -1031,3 +1031,6 @@ ALTER TABLE WebComms ADD COLUMN IF NOT EXISTS SubjectLine text;
 ALTER TABLE WebComms ADD COLUMN IF NOT EXISTS Emails text;
 ALTER TABLE WebComms ADD COLUMN IF NOT EXISTS DisplayOrder integer;
 ALTER TABLE WebComms ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+-- The employees who made up a deposit (DepositContributor).
+CREATE TABLE IF NOT EXISTS DepositContributors (DCID serial PRIMARY KEY, DepositID integer NOT NULL, EmployeeID integer NOT NULL);
