@@ -3133,3 +3133,70 @@ BEGIN
      OR (coalesce(p_ID, 0) <= 0 AND RefType = p_RefType AND RefID = p_RefID AND ContactGroupID = p_ContactGroupID AND coalesce(ColumnName, '') = coalesce(p_ColumnName, ''));
   NewID := p_ID;
 END $$;
+
+-- CommonFunctions.SaveIntegrationPartner: "SaveIntegrationPartner" (@in_IntegrationPartnerID, @in_CompanyName, @in_BaseUrl,
+-- @in_ClientID, @in_ClientSecret, @in_Token; the secrets in ENCRYPT64 form) adds or changes a partner.
+CREATE OR REPLACE FUNCTION SaveIntegrationPartner(p_IntegrationPartnerID integer, p_CompanyName varchar, p_BaseUrl varchar, p_ClientID varchar,
+  p_ClientSecret varchar, p_Token varchar) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE IntegrationPartners SET CompanyName = p_CompanyName, BaseUrl = p_BaseUrl, ClientID = p_ClientID, ClientSecret = p_ClientSecret, Token = p_Token
+  WHERE IntegrationPartnerID = p_IntegrationPartnerID;
+  IF NOT FOUND THEN
+    INSERT INTO IntegrationPartners (CompanyName, BaseUrl, ClientID, ClientSecret, Token) VALUES (p_CompanyName, p_BaseUrl, p_ClientID, p_ClientSecret, p_Token);
+  END IF;
+END $$;
+
+-- CommonFunctions.GetIntegrationPartner: "LoadIntegrationPartner" (@in_IntegrationPartnerID, @in_OverrideType) -> the
+-- partner, with the override type's visibility where one is named.
+CREATE OR REPLACE FUNCTION LoadIntegrationPartner(p_IntegrationPartnerID integer, p_OverrideType varchar) RETURNS TABLE (IntegrationPartnerID integer,
+  CompanyName varchar, BaseUrl varchar, ClientID varchar, ClientSecret varchar, Token varchar, Visibility varchar, AllowEditCredentials boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT p.IntegrationPartnerID, p.CompanyName::varchar, p.BaseUrl::varchar, p.ClientID::varchar, p.ClientSecret::varchar, p.Token::varchar,
+         coalesce((SELECT s.Visibility FROM IntegrationPartnerSettings s WHERE s.IntegrationPartnerID = p.IntegrationPartnerID AND s.OverrideType = $2 LIMIT 1), p.Visibility)::varchar,
+         p.AllowEditCredentials
+  FROM IntegrationPartners p WHERE p.IntegrationPartnerID = $1
+$$;
+
+-- Reconciliation: "EXEC GetCheckClearedDate <AccountID>, <CheckNumber>, <Amount>" -> the date the check cleared the
+-- bank (the reconciliation item that matches it), as text (scalar).
+CREATE OR REPLACE FUNCTION GetCheckClearedDate(p_AccountID integer, p_CheckNumber varchar, p_Amount numeric) RETURNS TABLE (ClearedDate text)
+LANGUAGE sql STABLE AS $$
+  SELECT to_char(max(r.ClearedDate), 'MM/DD/YYYY') FROM AutoRecItems r WHERE r.AccountID = $1 AND r.CheckNumber = $2 AND r.CheckAmount = $3 AND NOT r.IsDeleted
+$$;
+CREATE OR REPLACE FUNCTION GetCheckClearedDate(p_AccountID integer, p_CheckNumber integer, p_Amount numeric) RETURNS TABLE (ClearedDate text)
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM GetCheckClearedDate($1, $2::varchar, $3)
+$$;
+
+-- Lockbox: "EXEC GetELMENIAMgmtCoIDAssociationIDAndMemberID <ARTransactionID>" -> the bank's company ID, the
+-- association's code and the member's account number of the payment.
+CREATE OR REPLACE FUNCTION GetELMENIAMgmtCoIDAssociationIDAndMemberID(p_ARTransactionID integer) RETURNS TABLE (MgmtCoID varchar, AssociationID varchar, MemberID varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT b.ELMENIAMgmtCoID::varchar, c.ClientCode::varchar, ua.AccountNumber::varchar
+  FROM ARTransactions t JOIN Clients c ON c.ClientID = t.ClientID LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID
+  LEFT JOIN Accounts a ON a.AccountID = t.DebitAccountID LEFT JOIN Banks b ON b.BankID = a.BankID
+  WHERE t.ARTransactionID = $1
+$$;
+
+-- Lockbox: "EXEC GetELMENIADocument <ARTransactionID>, <DocumentType>" -> DocumentID of the payment's scanned items.
+CREATE OR REPLACE FUNCTION GetELMENIADocument(p_ARTransactionID integer, p_DocumentType integer) RETURNS TABLE (DocumentID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT d.DocumentID FROM Documents d WHERE d.ItemType = 21 AND d.ItemID = $1 AND d.DocType = $2 AND NOT d.IsDeleted ORDER BY d.DocumentID
+$$;
+
+-- RentalGroupUnitAccount: "EXEC LoadRentalGroupUnit <UnitAccountID>" -> the account with its home (a rental group's unit).
+CREATE OR REPLACE FUNCTION LoadRentalGroupUnit(p_UnitAccountID integer) RETURNS TABLE (UnitAccountID integer, UnitID integer, GroupID integer, ClientID integer,
+  AccountNumber varchar, RentalIdentifier varchar, UnitNumber varchar, Address1 varchar, RentalAmount numeric, RentalMinimum numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT ua.UnitAccountID, u.UnitID, ua.GroupID, ua.ClientID, ua.AccountNumber::varchar, u.RentalIdentifier::varchar, u.UnitNumber::varchar, u.Address1::varchar,
+         u.RentalAmount, u.RentalMinimum
+  FROM UnitAccounts ua LEFT JOIN Units u ON u.UnitID = ua.UnitID WHERE ua.UnitAccountID = $1
+$$;
+
+-- ARTransaction.ReverseEntry: "LoadRentalParentTransactions" (@ARTransaction) -> the entries split from the rental
+-- parent entry (SplitLinkID), with their cost center.
+CREATE OR REPLACE FUNCTION LoadRentalParentTransactions(p_ARTransactionID integer) RETURNS SETOF ARTransactionDetail
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ARTransactionDetail a WHERE a.SplitLinkID = $1 AND a.ARTransactionID <> $1 AND NOT a.IsDeleted ORDER BY a.ARTransactionID
+$$;
