@@ -3147,13 +3147,12 @@ BEGIN
   END IF;
 END $$;
 
--- CommonFunctions.GetIntegrationPartner: "LoadIntegrationPartner" (@in_IntegrationPartnerID, @in_OverrideType) -> the
--- partner, with the override type's visibility where one is named.
+-- CommonFunctions.GetIntegrationPartner: "LoadIntegrationPartner" (@in_IntegrationPartnerID, @in_OverrideType) -> the partner.
 CREATE OR REPLACE FUNCTION LoadIntegrationPartner(p_IntegrationPartnerID integer, p_OverrideType varchar) RETURNS TABLE (IntegrationPartnerID integer,
   CompanyName varchar, BaseUrl varchar, ClientID varchar, ClientSecret varchar, Token varchar, Visibility varchar, AllowEditCredentials boolean)
 LANGUAGE sql STABLE AS $$
   SELECT p.IntegrationPartnerID, p.CompanyName::varchar, p.BaseUrl::varchar, p.ClientID::varchar, p.ClientSecret::varchar, p.Token::varchar,
-         coalesce((SELECT s.Visibility FROM IntegrationPartnerSettings s WHERE s.IntegrationPartnerID = p.IntegrationPartnerID AND s.OverrideType = $2 LIMIT 1), p.Visibility)::varchar,
+         p.Visibility::varchar,
          p.AllowEditCredentials
   FROM IntegrationPartners p WHERE p.IntegrationPartnerID = $1
 $$;

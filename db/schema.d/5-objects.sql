@@ -1035,7 +1035,7 @@ ALTER TABLE WebComms ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT
 -- The employees who made up a deposit (DepositContributor).
 CREATE TABLE IF NOT EXISTS DepositContributors (DCID serial PRIMARY KEY, DepositID integer NOT NULL, EmployeeID integer NOT NULL);
 
--- Integration partners (SaveIntegrationPartner, LoadIntegrationPartner) and their settings by override type.
+-- Integration partners (SaveIntegrationPartner, LoadIntegrationPartner) and the banks' partner settings.
 CREATE TABLE IF NOT EXISTS IntegrationPartners (IntegrationPartnerID serial PRIMARY KEY, CompanyName varchar(50), BaseUrl varchar(255), ClientID varchar(100),
   ClientSecret varchar(100), Token varchar(100), Visibility varchar(50), AllowEditCredentials boolean NOT NULL DEFAULT false);
-CREATE TABLE IF NOT EXISTS IntegrationPartnerSettings (IntegrationPartnerID integer NOT NULL, OverrideType varchar(50), Visibility varchar(50));
+CREATE TABLE IF NOT EXISTS IntegrationPartnerSettings (IntegrationPartnerID integer NOT NULL, ProviderID integer, BankName varchar(100));
