@@ -1039,3 +1039,103 @@ CREATE TABLE IF NOT EXISTS DepositContributors (DCID serial PRIMARY KEY, Deposit
 CREATE TABLE IF NOT EXISTS IntegrationPartners (IntegrationPartnerID serial PRIMARY KEY, CompanyName varchar(50), BaseUrl varchar(255), ClientID varchar(100),
   ClientSecret varchar(100), Token varchar(100), Visibility varchar(50), AllowEditCredentials boolean NOT NULL DEFAULT false);
 CREATE TABLE IF NOT EXISTS IntegrationPartnerSettings (IntegrationPartnerID integer NOT NULL, ProviderID integer, BankName varchar(100));
+
+-- ===== Tables the objects' own SQL names =====
+
+-- A client's own order and showing of the web document folders (frmSelectClientWebDocumentFolder).
+CREATE TABLE IF NOT EXISTS CaliberWebHierarchy_ClientExceptions (
+  ID serial PRIMARY KEY,
+  CategoryID integer NOT NULL,
+  ClientID integer NOT NULL,
+  DisplayOrder integer NOT NULL DEFAULT 0,
+  Show boolean NOT NULL DEFAULT true,
+  AuthType integer NOT NULL DEFAULT 0
+);
+
+-- The web payment providers and their fields (CaliberWebPaymentProvider, CaliberWebProviderFields).
+CREATE TABLE IF NOT EXISTS CaliberWebPaymentProviders (
+  ProviderID serial PRIMARY KEY,
+  ProviderName varchar(100),
+  QueryStringFormat text,
+  URL varchar(255),
+  TenDigitAccountNumbers boolean NOT NULL DEFAULT false,
+  OptionLabel varchar(100),
+  IsDefault boolean NOT NULL DEFAULT false
+);
+CREATE TABLE IF NOT EXISTS CaliberWebProviderFields (
+  FieldID serial PRIMARY KEY,
+  ProviderID integer NOT NULL,
+  Label varchar(100),
+  Value text,
+  IsPassword boolean NOT NULL DEFAULT false
+);
+
+-- A client's logo (Client.ClientLogo reads ClientDetails.ClientLogo through DownloadObject).
+CREATE TABLE IF NOT EXISTS ClientDetails (
+  ClientID integer PRIMARY KEY,
+  ClientLogo bytea
+);
+
+-- The company's e-mail settings, stored whole (GlobalEmailSettings: ID, SettingBlob).
+CREATE TABLE IF NOT EXISTS GlobalEmailSettings (
+  ID serial PRIMARY KEY,
+  SettingBlob bytea
+);
+
+-- Import definitions and the banks they are linked to (the import and lockbox setups).
+CREATE TABLE IF NOT EXISTS ImportDefinitions (
+  ImportDefinitionID serial PRIMARY KEY,
+  DefinitionName varchar(100),
+  DefinitionBlob bytea,
+  ImportTypeEnum integer NOT NULL DEFAULT 0,
+  LockboxTAccountID integer NOT NULL DEFAULT 0,
+  LockboxPostingCodeID integer NOT NULL DEFAULT 0,
+  IsDeleted boolean NOT NULL DEFAULT false,
+  CreatedBy integer, LastModified timestamp, ModifiedBy integer
+);
+CREATE TABLE IF NOT EXISTS ImportLinkToBank (
+  LinkID serial PRIMARY KEY,
+  ImportDefID integer NOT NULL,
+  BankID integer NOT NULL,
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP,
+  TaskAgentFileTemplateId integer
+);
+
+-- The templates a custom field code is used in (CustomFieldCode).
+CREATE TABLE IF NOT EXISTS LinkCustomFieldCodeToTemplate (
+  CFCID integer NOT NULL,
+  TemplateID integer NOT NULL
+);
+
+-- The time and material entries a maintenance company's invoice line covers.
+CREATE TABLE IF NOT EXISTS MaintenanceCompanyLineItemDetails (
+  MCLineItemID integer NOT NULL,
+  TMID integer NOT NULL
+);
+
+-- Third-party contacts of an object (ThirdPartyContact).
+CREATE TABLE IF NOT EXISTS ThirdPartyContacts (
+  ThirdPartyContactID serial PRIMARY KEY,
+  RefType integer NOT NULL, RefID integer NOT NULL,
+  Show boolean NOT NULL DEFAULT true,
+  Name varchar(200), NameOption integer NOT NULL DEFAULT 0, Position varchar(100), Company varchar(200),
+  Phone varchar(50), Email varchar(255),
+  Address1 varchar(200), Address2 varchar(200), City varchar(100), State varchar(50), ZipCode varchar(20), Country varchar(100),
+  AllowAccess boolean NOT NULL DEFAULT false, UserID varchar(100), Password varchar(100), SendLetters boolean NOT NULL DEFAULT false,
+  CreatedBy integer, LastModified timestamp, ModifiedBy integer,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+-- The links and e-mail forms a client's web site shows (WebLink).
+CREATE TABLE IF NOT EXISTS WebLinks (
+  WebLinkID serial PRIMARY KEY,
+  ClientID integer NOT NULL,
+  CategoryID integer NOT NULL DEFAULT 0,
+  LinkType integer NOT NULL DEFAULT 0,
+  LinkText text, SubjectLine text, Emails text, URL text,
+  DisplayOrder integer NOT NULL DEFAULT 0,
+  AuthType integer NOT NULL DEFAULT 0,
+  ParentWebLinkID integer NOT NULL DEFAULT 0,
+  CreatedBy integer, LastModified timestamp, ModifiedBy integer,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
