@@ -2733,19 +2733,19 @@ $$;
 -- The transaction forms: "EXEC GetTransactionConfirmationToken" -> a new token for a transaction about to be written (scalar).
 CREATE OR REPLACE FUNCTION GetTransactionConfirmationToken() RETURNS TABLE (TokenID integer)
 LANGUAGE sql AS $$
-  INSERT INTO TransactionConfirmationTokens (Success) VALUES (false) RETURNING TokenID
+  INSERT INTO GLTransactionConfirmations (Success) VALUES (false) RETURNING TCID
 $$;
 
 -- "EXEC GetTransactionConfirmationTokenFromID <TokenID>" -> 1 when the token's transaction was written (scalar).
 CREATE OR REPLACE FUNCTION GetTransactionConfirmationTokenFromID(p_TokenID integer) RETURNS TABLE (Confirmed integer)
 LANGUAGE sql STABLE AS $$
-  SELECT coalesce((SELECT CASE WHEN t.Success THEN 1 ELSE 0 END FROM TransactionConfirmationTokens t WHERE t.TokenID = $1), 0)
+  SELECT coalesce((SELECT CASE WHEN t.Success THEN 1 ELSE 0 END FROM GLTransactionConfirmations t WHERE t.TCID = $1), 0)
 $$;
 
 -- GL, frmBankTransfer, frmMultiJEs: "EXEC FinalizeTransactionConfirmation <TokenID>" marks the token's transaction written.
 CREATE OR REPLACE FUNCTION FinalizeTransactionConfirmation(p_TokenID integer) RETURNS void
 LANGUAGE sql AS $$
-  UPDATE TransactionConfirmationTokens SET Success = true, ConfirmedDate = LOCALTIMESTAMP WHERE TokenID = $1
+  UPDATE GLTransactionConfirmations SET Success = true, ConfirmedDate = LOCALTIMESTAMP WHERE TCID = $1
 $$;
 
 -- Transaction accounts: "GetSystemTAccts" -> TAcctID, SystemTAcctID of the accounts the system keys.
@@ -3198,4 +3198,33 @@ $$;
 CREATE OR REPLACE FUNCTION LoadRentalParentTransactions(p_ARTransactionID integer) RETURNS SETOF ARTransactionDetail
 LANGUAGE sql STABLE AS $$
   SELECT * FROM ARTransactionDetail a WHERE a.SplitLinkID = $1 AND a.ARTransactionID <> $1 AND NOT a.IsDeleted ORDER BY a.ARTransactionID
+$$;
+
+-- ===== Rollbacks and billing items =====
+
+-- The posting forms, when a transaction fails part way: "EXEC RollbackARTransactions <TokenID>" flags deleted the AR
+-- entries written under the confirmation token (their GLTransactionID).
+CREATE OR REPLACE FUNCTION RollbackARTransactions(p_TokenID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE ARTransactions SET IsDeleted = true WHERE GLTransactionID = $1
+$$;
+
+-- "EXEC RollbackAppliedPaymentTransactions <TokenID>" flags deleted the payment applications written under the token.
+CREATE OR REPLACE FUNCTION RollbackAppliedPaymentTransactions(p_TokenID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE AppliedPayments SET IsDeleted = true WHERE GLTransactionID = $1
+$$;
+
+-- BillingRecord.SaveItems: "EXEC SaveBillingRecordItem <BillingRecordID>, <UnitID>, <UserID>" adds a home to the record.
+CREATE OR REPLACE FUNCTION SaveBillingRecordItem(p_BillingRecordID integer, p_UnitID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO BillingRecordItems (BillingRecordID, UnitID) SELECT $1, $2
+  WHERE NOT EXISTS (SELECT 1 FROM BillingRecordItems i WHERE i.BillingRecordID = $1 AND i.UnitID = $2)
+$$;
+
+-- BillingRecord.SaveItems: "EXEC ResetBillingRecordItemProcessing <BillingRecordID>, <UserID>" marks the record's
+-- homes to be billed again.
+CREATE OR REPLACE FUNCTION ResetBillingRecordItemProcessing(p_BillingRecordID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE BillingRecordItems SET Processed = false WHERE BillingRecordID = $1
 $$;

@@ -907,9 +907,9 @@ ALTER TABLE BankAccountRequests ADD COLUMN IF NOT EXISTS Status integer NOT NULL
 ALTER TABLE BankAccountRequests ADD COLUMN IF NOT EXISTS UserID integer;
 
 -- Tokens that confirm a transaction was written whole (GetTransactionConfirmationToken, FinalizeTransactionConfirmation).
-CREATE TABLE IF NOT EXISTS TransactionConfirmationTokens (TokenID serial PRIMARY KEY);
-ALTER TABLE TransactionConfirmationTokens ADD COLUMN IF NOT EXISTS Success boolean NOT NULL DEFAULT false;
-ALTER TABLE TransactionConfirmationTokens ADD COLUMN IF NOT EXISTS ConfirmedDate timestamp;
+CREATE TABLE IF NOT EXISTS GLTransactionConfirmations (TCID serial PRIMARY KEY);
+ALTER TABLE GLTransactionConfirmations ADD COLUMN IF NOT EXISTS Success boolean NOT NULL DEFAULT false;
+ALTER TABLE GLTransactionConfirmations ADD COLUMN IF NOT EXISTS ConfirmedDate timestamp;
 
 -- Printed letters tied to violation and problem actions (SaveActionPDocLink).
 CREATE TABLE IF NOT EXISTS ActionPDocLinks (RefType integer NOT NULL, RefID integer NOT NULL, ActionDate timestamp, PDocID integer NOT NULL);

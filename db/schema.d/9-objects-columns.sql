@@ -1275,3 +1275,6 @@ ALTER TABLE BankBatches ADD COLUMN IF NOT EXISTS StatementAlertSent boolean;
 ALTER TABLE BankBatches ADD COLUMN IF NOT EXISTS Source integer;
 ALTER TABLE BankBatches ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 ALTER TABLE BankBatches ADD COLUMN IF NOT EXISTS BankBatchNumber integer;
+CREATE TABLE IF NOT EXISTS BillingRecordItems (BillingRecordID integer NOT NULL);
+ALTER TABLE BillingRecordItems ADD COLUMN IF NOT EXISTS UnitID integer;
+ALTER TABLE BillingRecordItems ADD COLUMN IF NOT EXISTS Processed boolean NOT NULL DEFAULT false;
