@@ -86,6 +86,21 @@ Public Class ObjectsLoadSaveTests
     End Sub
 
     <Fact>
+    Public Sub ClientContact_Deleted_IsLeftOutOfTheAssociationsContacts()
+        Dim er As String = ""
+        Dim clientID As Integer = NewClient("Elm Court HOA")
+        Dim kept As New ClientContactXXX() With {.ClientID = clientID, .Name = "Kept Member"}
+        Dim gone As New ClientContactXXX() With {.ClientID = clientID, .Name = "Former Member"}
+        Assert.True(kept.Save(False, er), er)
+        Assert.True(gone.Save(False, er), er)
+        Assert.True(gone.Delete(er), er)
+
+        Dim c As New Client(mData.ConnectionString, mData.URL, mData.ConnectionType, 1) With {.ClientID = clientID}
+        c.ReloadContacts()
+        Assert.Equal({"Kept Member"}, c.Contacts.Cast(Of ClientContactXXX).Select(Function(x) x.Name).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub VendorNote_SavedWithAJobRating_ReadsBackItsRating()
         Dim er As String = ""
         Dim n As New VendorNoteXXX(mData.ConnectionString, mData.URL, mData.ConnectionType, 1) With {
