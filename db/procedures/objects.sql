@@ -3228,3 +3228,46 @@ CREATE OR REPLACE FUNCTION ResetBillingRecordItemProcessing(p_BillingRecordID in
 LANGUAGE sql AS $$
   UPDATE BillingRecordItems SET Processed = false WHERE BillingRecordID = $1
 $$;
+
+-- ===== The mailing matrix defaults =====
+
+-- MailingMatrixDefault: "GetDefaultMailMatrix" -> each kind of correspondence with its default and enabled
+-- ways (bit masks) and whether mail is mandatory.
+CREATE OR REPLACE FUNCTION GetDefaultMailMatrix() RETURNS SETOF MailingMatrixDefaults
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM MailingMatrixDefaults m ORDER BY m.MailingMatrixID
+$$;
+
+-- MailingMatrixDefault.Save: "UpdateDefaultMailMatrix" (@MailingMatrixID, @DefaultBitMask, @EnabledBitMask, @ForceMail, @UserID).
+CREATE OR REPLACE FUNCTION UpdateDefaultMailMatrix(p_MailingMatrixID integer, p_DefaultBitMask integer, p_EnabledBitMask integer, p_ForceMail boolean, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE MailingMatrixDefaults SET DefaultBitMask = $2, EnabledBitMask = $3, MakeMailMandatory = CASE WHEN $4 THEN 1 ELSE 0 END WHERE MailingMatrixID = $1
+$$;
+
+-- MailMatrixDefaultByType: "GetContactMailMatrixDefaults" -> the defaults of each correspondence for each kind of contact.
+CREATE OR REPLACE FUNCTION GetContactMailMatrixDefaults() RETURNS SETOF ContactMailMatrixDefaults
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ContactMailMatrixDefaults d ORDER BY d.CorrespondenceTypeID, d.ContactType
+$$;
+
+-- MailMatrixDefaultByType.Save: "UpdateDefaultMailMatrixByType" (@ID, @CorrespondenceType, @ContactType, @DefaultBitMask, @UserID).
+CREATE OR REPLACE FUNCTION UpdateDefaultMailMatrixByType(p_ID integer, p_CorrespondenceType integer, p_ContactType integer, p_DefaultBitMask integer, p_UserID integer) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE ContactMailMatrixDefaults SET DefaultBitMask = p_DefaultBitMask
+  WHERE (ID = p_ID AND coalesce(p_ID, 0) > 0) OR (coalesce(p_ID, 0) <= 0 AND CorrespondenceTypeID = p_CorrespondenceType AND ContactType = p_ContactType);
+  IF NOT FOUND THEN
+    INSERT INTO ContactMailMatrixDefaults (CorrespondenceTypeID, ContactType, DefaultBitMask) VALUES (p_CorrespondenceType, p_ContactType, p_DefaultBitMask);
+  END IF;
+END $$;
+
+-- Template.Save: "EXEC SetMailingMatrixForMiscTemplate <InMailingMatrix>, <TemplateID>, @Name, <UserType>, <MailingMatrixID>, <UserID>" puts the
+-- template in the mailing matrix as a correspondence of its own (or takes it out).
+CREATE OR REPLACE FUNCTION SetMailingMatrixForMiscTemplate(p_InMailingMatrix integer, p_TemplateID integer, p_Name varchar, p_UserType integer,
+  p_MailingMatrixID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM MailingMatrixDefaults WHERE TemplateID = $2 AND $1 = 0;
+  UPDATE MailingMatrixDefaults SET Correspondence = $3 WHERE TemplateID = $2 AND $1 <> 0;
+  INSERT INTO MailingMatrixDefaults (Correspondence, TemplateID, UserType) SELECT $3, $2, $4
+  WHERE $1 <> 0 AND NOT EXISTS (SELECT 1 FROM MailingMatrixDefaults m WHERE m.TemplateID = $2);
+$$;

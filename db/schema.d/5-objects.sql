@@ -1139,3 +1139,16 @@ CREATE TABLE IF NOT EXISTS WebLinks (
   CreatedBy integer, LastModified timestamp, ModifiedBy integer,
   IsDeleted boolean NOT NULL DEFAULT false
 );
+
+-- The mailing matrix: each kind of correspondence with its default and enabled ways, and the defaults by kind of contact.
+CREATE TABLE IF NOT EXISTS MailingMatrixDefaults (MailingMatrixID serial PRIMARY KEY);
+ALTER TABLE MailingMatrixDefaults ADD COLUMN IF NOT EXISTS Correspondence varchar(400);
+ALTER TABLE MailingMatrixDefaults ADD COLUMN IF NOT EXISTS DefaultBitMask integer NOT NULL DEFAULT 0;
+ALTER TABLE MailingMatrixDefaults ADD COLUMN IF NOT EXISTS EnabledBitMask integer NOT NULL DEFAULT 0;
+ALTER TABLE MailingMatrixDefaults ADD COLUMN IF NOT EXISTS MakeMailMandatory integer NOT NULL DEFAULT 0;
+ALTER TABLE MailingMatrixDefaults ADD COLUMN IF NOT EXISTS TemplateID integer;
+ALTER TABLE MailingMatrixDefaults ADD COLUMN IF NOT EXISTS UserType integer;
+CREATE TABLE IF NOT EXISTS ContactMailMatrixDefaults (ID serial PRIMARY KEY);
+ALTER TABLE ContactMailMatrixDefaults ADD COLUMN IF NOT EXISTS CorrespondenceTypeID integer;
+ALTER TABLE ContactMailMatrixDefaults ADD COLUMN IF NOT EXISTS ContactType integer;
+ALTER TABLE ContactMailMatrixDefaults ADD COLUMN IF NOT EXISTS DefaultBitMask integer NOT NULL DEFAULT 0;
