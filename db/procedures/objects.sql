@@ -3271,3 +3271,39 @@ LANGUAGE sql AS $$
   INSERT INTO MailingMatrixDefaults (Correspondence, TemplateID, UserType) SELECT $3, $2, $4
   WHERE $1 <> 0 AND NOT EXISTS (SELECT 1 FROM MailingMatrixDefaults m WHERE m.TemplateID = $2);
 $$;
+
+-- ===== Violation stages =====
+
+-- The stages (with their letters and fines) of the notification process a violation item follows in a client:
+-- the client's override for the item, else the client's compliance process.
+DROP VIEW IF EXISTS NotificationStageDetail CASCADE;
+CREATE VIEW NotificationStageDetail AS
+  SELECT s.StageID, s.ProcessID, s.TemplateID, (SELECT t.Name FROM Templates t WHERE t.TemplateID = s.TemplateID) AS Name,
+         s.FollowUpDays, s.FineAmount::text AS FineAmount, s.AssessFine, s.DisplayOrder
+  FROM NotificationStages s WHERE NOT s.IsDeleted;
+
+-- Violation, frmMassViolation: "LoadStagesForViolationItem" (@ClientID, @KBItemID).
+CREATE OR REPLACE FUNCTION LoadStagesForViolationItem(p_ClientID integer, p_KBItemID integer) RETURNS SETOF NotificationStageDetail
+LANGUAGE sql STABLE AS $$
+  SELECT s.* FROM NotificationStageDetail s
+  WHERE s.ProcessID = coalesce((SELECT o.ProcessID FROM KBItemOverrides o WHERE o.ClientID = $1 AND o.KBItemID = $2 AND NOT o.IsDeleted AND coalesce(o.ProcessID, 0) > 0 LIMIT 1),
+                               (SELECT c.NPComplianceID FROM Clients c WHERE c.ClientID = $1))
+  ORDER BY s.DisplayOrder
+$$;
+
+-- Violation: "GetViolationNextActionStage" (@ViolationID) -> the stage after the one the violation's last action reached
+-- (the first stage when it has none).
+CREATE OR REPLACE FUNCTION GetViolationNextActionStage(p_ViolationID integer) RETURNS SETOF NotificationStageDetail
+LANGUAGE sql STABLE AS $$
+  SELECT s.* FROM Violations v, LoadStagesForViolationItem(v.ClientID, v.KBItemID) s
+  WHERE v.ViolationID = $1
+    AND s.DisplayOrder > coalesce((SELECT x.DisplayOrder FROM ViolationActions a JOIN NotificationStages x ON x.StageID = a.StageID
+                                   WHERE a.ViolationID = $1 AND NOT a.IsDeleted ORDER BY a.ActionDate DESC, a.VActionID DESC LIMIT 1), -1)
+  ORDER BY s.DisplayOrder LIMIT 1
+$$;
+
+-- Violation: "GetViolationNextActionIDAndFine" (@ViolationID) -> NextStageID, NextFineAmount.
+CREATE OR REPLACE FUNCTION GetViolationNextActionIDAndFine(p_ViolationID integer) RETURNS TABLE (NextStageID integer, NextFineAmount text)
+LANGUAGE sql STABLE AS $$
+  SELECT s.StageID, s.FineAmount FROM GetViolationNextActionStage($1) s
+$$;
