@@ -3307,3 +3307,44 @@ CREATE OR REPLACE FUNCTION GetViolationNextActionIDAndFine(p_ViolationID integer
 LANGUAGE sql STABLE AS $$
   SELECT s.StageID, s.FineAmount FROM GetViolationNextActionStage($1) s
 $$;
+
+-- ===== Web document folders =====
+
+-- frmSelectClientWebDocumentFolder: "EXEC CaliberWeb_LoadDocNodes <ClientID>" -> the web site's document folders as
+-- the client shows them (its own order and showing); with 0, the folders as every client starts with them.
+CREATE OR REPLACE FUNCTION CaliberWeb_LoadDocNodes(p_ClientID integer) RETURNS TABLE (CategoryID integer, ParentID integer, CategoryName varchar,
+  CategoryType integer, DisplayOrder integer, Show boolean, AuthType integer)
+LANGUAGE sql STABLE AS $$
+  SELECT h.CategoryID, h.ParentID, h.CategoryName::varchar, h.CategoryType, e.DisplayOrder, e.Show, e.AuthType
+  FROM CaliberWebHierarchy_ClientExceptions e JOIN CaliberWebHierarchy h ON h.CategoryID = e.CategoryID
+  WHERE $1 <> 0 AND e.ClientID = $1
+  UNION ALL
+  SELECT h.CategoryID, h.ParentID, h.CategoryName::varchar, h.CategoryType, h.DisplayOrder, h.Show, h.AuthType
+  FROM CaliberWebHierarchy h WHERE $1 = 0
+  ORDER BY 5, 1
+$$;
+
+-- CommonFunctions.GetWebDocFolder: "EXEC GetWebDocFolderHierarchyByCategoryID <CategoryID>" -> the folder's path
+-- (Folder, its names from the top joined by '\') and CategoryID.
+CREATE OR REPLACE FUNCTION GetWebDocFolderHierarchyByCategoryID(p_CategoryID integer) RETURNS TABLE (Folder text, CategoryID integer)
+LANGUAGE sql STABLE AS $$
+  WITH RECURSIVE up(CategoryID, ParentID, Path, Depth) AS (
+    SELECT h.CategoryID, h.ParentID, h.CategoryName::text, 0 FROM CaliberWebHierarchy h WHERE h.CategoryID = $1
+    UNION ALL
+    SELECT p.CategoryID, p.ParentID, p.CategoryName || '\' || up.Path, up.Depth + 1 FROM CaliberWebHierarchy p JOIN up ON p.CategoryID = up.ParentID WHERE up.Depth < 50)
+  SELECT u.Path, $1 FROM up u ORDER BY u.Depth DESC LIMIT 1
+$$;
+
+-- CommonFunctions.GetWebDocFolder: "EXEC GetWebDocFolderHierarchy <DocumentID>, <ClientID>" -> the path of the folder the
+-- web document is filed in.
+CREATE OR REPLACE FUNCTION GetWebDocFolderHierarchy(p_DocumentID integer, p_ClientID integer) RETURNS TABLE (Folder text, CategoryID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT f.Folder, f.CategoryID FROM Documents d, GetWebDocFolderHierarchyByCategoryID(d.WebCategoryID) f WHERE d.DocumentID = $1
+$$;
+
+-- ClientWebSetting.LoadDocs: "EXEC LoadWebDocs <ClientID>, <UserType>" -> the client's documents shown on the web
+-- site (filed in a web folder).
+CREATE OR REPLACE FUNCTION LoadWebDocs(p_ClientID integer, p_UserType integer) RETURNS SETOF Documents
+LANGUAGE sql STABLE AS $$
+  SELECT d.* FROM Documents d WHERE d.ItemType = 1 AND d.ItemID = $1 AND d.DisplayOnWeb AND NOT d.IsDeleted ORDER BY d.DisplayOrder, d.DocumentID
+$$;

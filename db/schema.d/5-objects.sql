@@ -1152,3 +1152,14 @@ CREATE TABLE IF NOT EXISTS ContactMailMatrixDefaults (ID serial PRIMARY KEY);
 ALTER TABLE ContactMailMatrixDefaults ADD COLUMN IF NOT EXISTS CorrespondenceTypeID integer;
 ALTER TABLE ContactMailMatrixDefaults ADD COLUMN IF NOT EXISTS ContactType integer;
 ALTER TABLE ContactMailMatrixDefaults ADD COLUMN IF NOT EXISTS DefaultBitMask integer NOT NULL DEFAULT 0;
+
+-- The web site's document folders (CaliberWeb_LoadDocNodes, GetWebDocFolderHierarchy).
+CREATE TABLE IF NOT EXISTS CaliberWebHierarchy (
+  CategoryID serial PRIMARY KEY,
+  ParentID integer NOT NULL DEFAULT 0,
+  CategoryName varchar(100),
+  CategoryType integer NOT NULL DEFAULT 0,
+  DisplayOrder integer NOT NULL DEFAULT 0,
+  Show boolean NOT NULL DEFAULT true,
+  AuthType integer NOT NULL DEFAULT 0
+);

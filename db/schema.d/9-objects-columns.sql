@@ -1278,3 +1278,4 @@ ALTER TABLE BankBatches ADD COLUMN IF NOT EXISTS BankBatchNumber integer;
 CREATE TABLE IF NOT EXISTS BillingRecordItems (BillingRecordID integer NOT NULL);
 ALTER TABLE BillingRecordItems ADD COLUMN IF NOT EXISTS UnitID integer;
 ALTER TABLE BillingRecordItems ADD COLUMN IF NOT EXISTS Processed boolean NOT NULL DEFAULT false;
+ALTER TABLE Documents ADD COLUMN IF NOT EXISTS WebCategoryID integer;
