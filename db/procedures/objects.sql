@@ -3348,3 +3348,51 @@ CREATE OR REPLACE FUNCTION LoadWebDocs(p_ClientID integer, p_UserType integer) R
 LANGUAGE sql STABLE AS $$
   SELECT d.* FROM Documents d WHERE d.ItemType = 1 AND d.ItemID = $1 AND d.DisplayOnWeb AND NOT d.IsDeleted ORDER BY d.DisplayOrder, d.DocumentID
 $$;
+
+-- ===== Billing record lines =====
+
+-- The charge line each home of a billing record gets: the home's current account, owner and the record's
+-- posting code, cost center and transaction account (what BillingTransactionRecord reads).
+CREATE OR REPLACE FUNCTION LoadBillingRecordTransactionItems(p_BillingRecordID integer, p_BilledItemType integer, p_TAcctID integer, p_PostingDate timestamp,
+  p_PostingCodeID integer, p_Amount numeric, p_ClientID integer) RETURNS TABLE (SourceID integer, UnitID integer, UnitAccountID integer, UnitAccountNumber varchar,
+  UnitNumber varchar, LotNumber integer, UnitAddress varchar, OwnerID integer, OwnerName varchar, ClientID integer, ClientName varchar, ClientCode varchar,
+  GroupName varchar, GroupCode varchar, BillingRecordName varchar, BillingRecordDescription text, LineItemDescription varchar, Amount numeric,
+  PostingDate timestamp, RefNumber varchar, TAcctID integer, TAcctName varchar, CostCenterID integer, CostCenter varchar, PCCostCenterID integer,
+  PCCostCenter varchar, ARBasis integer, HOld boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT br.BillingRecordID, u.UnitID, ua.UnitAccountID, ua.AccountNumber::varchar, u.UnitNumber::varchar, u.LotNumber, u.Address1::varchar,
+         ct.ContactID, ct.DisplayName::varchar, c.ClientID, c.ClientName::varchar, c.ClientCode::varchar, g.GroupName::varchar, g.GroupCode::varchar,
+         br.Name::varchar, br.Description::text, pc.LineItemDescription::varchar, coalesce($6, br.Amount), $4, NULL::varchar,
+         coalesce(nullif($3, 0), br.TacctID), (SELECT t.TAcctName::varchar FROM TransactionAccounts t WHERE t.TAcctID = coalesce(nullif($3, 0), br.TacctID)),
+         br.CostCenterID, (SELECT cc.CostCenterName::varchar FROM CostCenters cc WHERE cc.CostCenterID = br.CostCenterID),
+         pc.CostCenterID, (SELECT cc.CostCenterName::varchar FROM CostCenters cc WHERE cc.CostCenterID = pc.CostCenterID),
+         c.ARBasis, ua.Hold
+  FROM BillingRecords br JOIN BillingRecordItems i ON i.BillingRecordID = br.BillingRecordID
+  JOIN Units u ON u.UnitID = i.UnitID AND NOT u.IsDeleted
+  JOIN Clients c ON c.ClientID = u.ClientID
+  LEFT JOIN Groups g ON g.GroupID = u.GroupID
+  LEFT JOIN UnitAccounts ua ON ua.UnitID = u.UnitID AND ua.IsCurrent AND NOT ua.IsDeleted
+  LEFT JOIN LinkContactToUnitAccount l ON l.UnitAccountID = ua.UnitAccountID AND l.IsPrimary
+  LEFT JOIN Contacts ct ON ct.ContactID = l.ContactID
+  LEFT JOIN PostingCodes pc ON pc.PostingCodeID = coalesce(nullif($5, 0), br.PostingCodeID)
+  WHERE br.BillingRecordID = $1
+  ORDER BY u.UnitNumber, u.UnitID
+$$;
+
+-- BillingRecordShort: "EXEC LoadBillingRecordTransactionItemsShort <BillingRecordID>, <BilledItemType>, <TAcctID>, <Amount>".
+CREATE OR REPLACE FUNCTION LoadBillingRecordTransactionItemsShort(p_BillingRecordID integer, p_BilledItemType integer, p_TAcctID integer, p_Amount numeric)
+RETURNS TABLE (SourceID integer, UnitID integer, UnitAccountID integer, UnitAccountNumber varchar,
+  UnitNumber varchar, LotNumber integer, UnitAddress varchar, OwnerID integer, OwnerName varchar, ClientID integer, ClientName varchar, ClientCode varchar,
+  GroupName varchar, GroupCode varchar, BillingRecordName varchar, BillingRecordDescription text, LineItemDescription varchar, Amount numeric,
+  PostingDate timestamp, RefNumber varchar, TAcctID integer, TAcctName varchar, CostCenterID integer, CostCenter varchar, PCCostCenterID integer,
+  PCCostCenter varchar, ARBasis integer, HOld boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM LoadBillingRecordTransactionItems($1, $2, $3, NULL, 0, $4, 0)
+$$;
+
+-- BillingRecord: "EXEC LoadUnitBillingRecordItemFields <ClientID>" -> each home's billing values.
+CREATE OR REPLACE FUNCTION LoadUnitBillingRecordItemFields(p_ClientID integer) RETURNS TABLE (UnitID integer, BillableSQFT integer, BillingValue numeric,
+  PercentOwnership numeric, PercentOther numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT u.UnitID, u.BillableSQFT, u.BillingValue, u.PercentOwnership, u.PercentOther FROM Units u WHERE u.ClientID = $1 AND NOT u.IsDeleted ORDER BY u.UnitID
+$$;
