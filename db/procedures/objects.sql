@@ -3184,12 +3184,14 @@ LANGUAGE sql STABLE AS $$
   SELECT d.DocumentID FROM Documents d WHERE d.ItemType = 21 AND d.ItemID = $1 AND d.DocType = $2 AND NOT d.IsDeleted ORDER BY d.DocumentID
 $$;
 
--- RentalGroupUnitAccount: "EXEC LoadRentalGroupUnit <UnitAccountID>" -> the account with its home (a rental group's unit).
+-- RentalGroupUnitAccount: "EXEC LoadRentalGroupUnit <UnitAccountID>" -> the account with its owner's name, group and home.
 CREATE OR REPLACE FUNCTION LoadRentalGroupUnit(p_UnitAccountID integer) RETURNS TABLE (UnitAccountID integer, UnitID integer, GroupID integer, ClientID integer,
-  AccountNumber varchar, RentalIdentifier varchar, UnitNumber varchar, Address1 varchar, RentalAmount numeric, RentalMinimum numeric)
+  AccountNumber varchar, DisplayName varchar, GroupName varchar, RentalIdentifier varchar, UnitNumber varchar, Address1 varchar, RentalAmount numeric, RentalMinimum numeric)
 LANGUAGE sql STABLE AS $$
-  SELECT ua.UnitAccountID, u.UnitID, ua.GroupID, ua.ClientID, ua.AccountNumber::varchar, u.RentalIdentifier::varchar, u.UnitNumber::varchar, u.Address1::varchar,
-         u.RentalAmount, u.RentalMinimum
+  SELECT ua.UnitAccountID, u.UnitID, ua.GroupID, ua.ClientID, ua.AccountNumber::varchar,
+         (SELECT ct.DisplayName::varchar FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID WHERE l.UnitAccountID = ua.UnitAccountID AND l.IsPrimary LIMIT 1),
+         (SELECT g.GroupName::varchar FROM Groups g WHERE g.GroupID = coalesce(ua.GroupID, u.GroupID)),
+         u.RentalIdentifier::varchar, u.UnitNumber::varchar, u.Address1::varchar, u.RentalAmount, u.RentalMinimum
   FROM UnitAccounts ua LEFT JOIN Units u ON u.UnitID = ua.UnitID WHERE ua.UnitAccountID = $1
 $$;
 
@@ -3395,4 +3397,11 @@ CREATE OR REPLACE FUNCTION LoadUnitBillingRecordItemFields(p_ClientID integer) R
   PercentOwnership numeric, PercentOther numeric)
 LANGUAGE sql STABLE AS $$
   SELECT u.UnitID, u.BillableSQFT, u.BillingValue, u.PercentOwnership, u.PercentOther FROM Units u WHERE u.ClientID = $1 AND NOT u.IsDeleted ORDER BY u.UnitID
+$$;
+
+-- CommonFunctions.IsBankUnion: "EXEC IsBankUnion <AccountID>" -> true when the account's bank is integrated as
+-- AdvancedIntegrationBanks.UnionBank (4) (scalar).
+CREATE OR REPLACE FUNCTION IsBankUnion(p_AccountID integer) RETURNS TABLE (IsUnion boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce((SELECT b.UseAdvancedIntegration = 4 FROM Accounts a JOIN Banks b ON b.BankID = a.BankID WHERE a.AccountID = $1), false)
 $$;
