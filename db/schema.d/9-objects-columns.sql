@@ -735,7 +735,7 @@ ALTER TABLE DelinquencyActions ADD COLUMN IF NOT EXISTS StatementBeginDate times
 ALTER TABLE DelinquencyActions ADD COLUMN IF NOT EXISTS StatementDueDate timestamp;
 ALTER TABLE DelinquencyActions ADD COLUMN IF NOT EXISTS ActionDate timestamp;
 ALTER TABLE DelinquencyActions ADD COLUMN IF NOT EXISTS BatchID integer;
-ALTER TABLE DelinquencyActions ADD COLUMN IF NOT EXISTS IsDeleted boolean;
+ALTER TABLE DelinquencyActions ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 ALTER TABLE DelinquencyActions ADD COLUMN IF NOT EXISTS UseLastZeroBalanceDate boolean;
 ALTER TABLE DelinquencyActions ADD COLUMN IF NOT EXISTS CollateStatementsAndLetters boolean;
 ALTER TABLE DelinquencyActions ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
@@ -896,7 +896,7 @@ ALTER TABLE Pets ADD COLUMN IF NOT EXISTS Breed varchar;
 ALTER TABLE Pets ADD COLUMN IF NOT EXISTS Size varchar;
 ALTER TABLE Pets ADD COLUMN IF NOT EXISTS LicenseNumber varchar;
 ALTER TABLE Pets ADD COLUMN IF NOT EXISTS Notes text;
-ALTER TABLE Pets ADD COLUMN IF NOT EXISTS IsDeleted boolean;
+ALTER TABLE Pets ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 ALTER TABLE Pets ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
 CREATE TABLE IF NOT EXISTS PrintedDocuments (PDocID serial PRIMARY KEY);
@@ -1217,7 +1217,7 @@ ALTER TABLE DelinquencyStageFeeOverrides ADD COLUMN IF NOT EXISTS Amount numeric
 ALTER TABLE DelinquencyStageFeeOverrides ADD COLUMN IF NOT EXISTS Percentage boolean;
 ALTER TABLE DelinquencyStageFeeOverrides ADD COLUMN IF NOT EXISTS PercentageAmount numeric(19,4);
 ALTER TABLE DelinquencyStageFeeOverrides ADD COLUMN IF NOT EXISTS Included boolean;
-ALTER TABLE DelinquencyStageFeeOverrides ADD COLUMN IF NOT EXISTS IsDeleted boolean;
+ALTER TABLE DelinquencyStageFeeOverrides ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 ALTER TABLE DelinquencyStageFeeOverrides ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 CREATE TABLE IF NOT EXISTS BillingRecords (BillingRecordID serial PRIMARY KEY);
 ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS ClientID integer;
