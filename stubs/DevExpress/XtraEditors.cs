@@ -108,11 +108,13 @@ namespace DevExpress.XtraEditors
         }
         protected virtual void OnEditValueChanging(ChangingEventArgs e)
         {
+            if (properties.IsLoading) return;
             EditValueChanging?.Invoke(this, e);
             properties.RaiseEditValueChanging(this, e);
         }
         protected virtual void OnEditValueChanged()
         {
+            if (properties.IsLoading) return;
             EditValueChanged?.Invoke(this, EventArgs.Empty);
             properties.RaiseEditValueChanged(this, EventArgs.Empty);
         }
@@ -842,6 +844,8 @@ namespace DevExpress.XtraEditors
         FormIconOptions iconOptions;
         public FormIconOptions IconOptions => iconOptions ?? (iconOptions = new FormIconOptions(this));
         public FormBorderEffect FormBorderEffect { get; set; }
+        /// <summary>Declared here as well: Mono's WinForms lacks the .NET 4.7 event (its DPI never changes).</summary>
+        public new event EventHandler DpiChangedBeforeParent;
     }
 
     /// <summary>A user control of the suite; a WinForms UserControl.</summary>
@@ -964,7 +968,9 @@ namespace DevExpress.XtraEditors
         }
         public bool CheckOnClick { get => box.CheckOnClick; set => box.CheckOnClick = value; }
         public bool MultiColumn { get => box.MultiColumn; set => box.MultiColumn = value; }
-        public SelectionMode SelectionMode { get => box.SelectionMode; set => box.SelectionMode = value; }
+        SelectionMode selectionMode = SelectionMode.One;
+        /// <summary>WinForms' checked list selects one item at most: a multiple mode is kept here and selects one there.</summary>
+        public SelectionMode SelectionMode { get => selectionMode; set { selectionMode = value; box.SelectionMode = value == SelectionMode.None ? value : SelectionMode.One; } }
         public int ItemCount => Items.Count;
         public virtual int SelectedIndex { get => box.SelectedIndex; set => box.SelectedIndex = value; }
         public virtual object SelectedItem { get => box.SelectedItem; set => box.SelectedItem = value; }
