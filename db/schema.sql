@@ -267,7 +267,7 @@ ALTER TABLE Clients
   ADD COLUMN IF NOT EXISTS AppliedPaymentSortType integer DEFAULT 0, ADD COLUMN IF NOT EXISTS UseCaliberWeb boolean DEFAULT false,
   ADD COLUMN IF NOT EXISTS AccountNumberMinLength integer DEFAULT 0, ADD COLUMN IF NOT EXISTS AccountNumberSetting integer DEFAULT 0,
   ADD COLUMN IF NOT EXISTS AccountNumberUseDelimiter boolean DEFAULT false, ADD COLUMN IF NOT EXISTS AccountNumberUseSuffix boolean DEFAULT false,
-  ADD COLUMN IF NOT EXISTS AccountNumbersRun varchar(50), ADD COLUMN IF NOT EXISTS AllowAdHoc boolean DEFAULT false,
+  ADD COLUMN IF NOT EXISTS AccountNumbersRun boolean DEFAULT false, ADD COLUMN IF NOT EXISTS AllowAdHoc boolean DEFAULT false,
   ADD COLUMN IF NOT EXISTS AppealDays integer DEFAULT 0,
   ADD COLUMN IF NOT EXISTS BillingAddress1 varchar(100), ADD COLUMN IF NOT EXISTS BillingAddress2 varchar(100), ADD COLUMN IF NOT EXISTS BillingAddress3 varchar(100),
   ADD COLUMN IF NOT EXISTS BillingCity varchar(50), ADD COLUMN IF NOT EXISTS BillingState varchar(20), ADD COLUMN IF NOT EXISTS BillingZip varchar(20),
@@ -302,6 +302,19 @@ ALTER TABLE Clients
   ADD COLUMN IF NOT EXISTS LastModified timestamp, ADD COLUMN IF NOT EXISTS ModifiedBy integer;
 -- The program's own mark of an active client, which it writes when it saves a new client (Client.Save).
 ALTER TABLE Clients ADD COLUMN IF NOT EXISTS Active varchar(100);
+-- AccountNumbersRun is a bit that always holds a value (Client reads it as text into a Boolean); a
+-- database that took it as text gets the bit (the client view of db/procedures/objects.sql, which
+-- names it, is made again there).
+DO $$
+BEGIN
+  IF (SELECT data_type FROM information_schema.columns WHERE table_schema = current_schema() AND table_name = 'clients'
+      AND column_name = 'accountnumbersrun') <> 'boolean' THEN
+    DROP VIEW IF EXISTS ClientDetail CASCADE;
+    ALTER TABLE Clients ALTER COLUMN AccountNumbersRun TYPE boolean USING CAST(NULLIF(AccountNumbersRun, '') AS boolean);
+  END IF;
+END $$;
+ALTER TABLE Clients ALTER COLUMN AccountNumbersRun SET DEFAULT false;
+UPDATE Clients SET AccountNumbersRun = false WHERE AccountNumbersRun IS NULL;
 
 ALTER TABLE Units
   ADD COLUMN IF NOT EXISTS Address2 varchar(100), ADD COLUMN IF NOT EXISTS City varchar(50), ADD COLUMN IF NOT EXISTS State varchar(20),
