@@ -848,3 +848,17 @@ CREATE OR REPLACE FUNCTION LoadSendLetterRecipients(GroupID integer, ClientID in
   ExpiredInsurance boolean, ExpiringInsurance boolean, ExpiringDays integer, ACHFilter integer, DistrictNumber varchar, UserID integer, ThirdParty boolean)
 RETURNS SETOF shell_RecipientRows
 LANGUAGE sql STABLE AS $$ SELECT * FROM LoadEmailAlertRecipients($1, $2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, $14, $15, $16, $17, $18) $$;
+
+-- ===== Web portal settings (frmCaliberWebClientWizard, CaliberWebSettingsWizardHelper) =====
+
+-- frmCaliberWebClientWizard: "EXEC [SaveCaliberWebSetting] clientID, use, userID" switches the client's web portal on or off.
+CREATE OR REPLACE FUNCTION SaveCaliberWebSetting(ClientID integer, UseCaliberWeb boolean, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Clients c SET UseCaliberWeb = $2 WHERE c.ClientID = $1
+$$;
+
+-- CaliberWebSettingsWizardHelper: LoadCaliberWebSettingsForContactGroup @ContactGroupID -> the group's portal sections.
+CREATE OR REPLACE FUNCTION LoadCaliberWebSettingsForContactGroup(ContactGroupID integer) RETURNS SETOF CaliberWebContactGroupSettings
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM CaliberWebContactGroupSettings s WHERE s.GroupID = $1 ORDER BY s.SettingID
+$$;

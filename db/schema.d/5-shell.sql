@@ -44,3 +44,14 @@ CREATE TABLE IF NOT EXISTS PhoneTypes (
   PhoneType varchar(50) NOT NULL,
   IsDeleted boolean NOT NULL DEFAULT false
 );
+
+-- The web portal's sections a client contact group may see (CaliberWebCCSettings).
+CREATE TABLE IF NOT EXISTS CaliberWebContactGroupSettings (
+  SettingID serial PRIMARY KEY,
+  ClientID integer NOT NULL DEFAULT 0,
+  GroupID integer NOT NULL,
+  CCCompliance boolean NOT NULL DEFAULT false, CCDelinquency boolean NOT NULL DEFAULT false, CCDocuments boolean NOT NULL DEFAULT false,
+  CCInvoices boolean NOT NULL DEFAULT false, CCMaintenance boolean NOT NULL DEFAULT false, CCNotifications boolean NOT NULL DEFAULT false,
+  CCArchitectural boolean NOT NULL DEFAULT false, CCServiceRequest boolean NOT NULL DEFAULT false, CCProfile boolean NOT NULL DEFAULT false,
+  CCWebLinks boolean NOT NULL DEFAULT false
+);
