@@ -87,4 +87,229 @@ Public Class PayablesInvoiceJobTests
         Assert.True(d.SelectFill("SELECT * FROM APApprovals WHERE IsDeleted = 0 AND InvoiceID = " & inv.InvoiceID & " AND ApproverType = 0 ORDER BY ApprovalDate", "A", ds, er), er)
         Assert.Equal("Pat Manager", ds.Tables("A").Rows.Cast(Of DataRow).Single()("ApproverName"))
     End Sub
+    <Fact>
+    Public Sub PayingAnInvoice_TakesTheNextCheckOfTheAccount_AndLeavesNothingOwing()
+        Dim inv As Invoice = NewInvoice("PJ-400")
+        Dim er As String = ""
+        Assert.True(inv.Save(er), er)
+        Dim d As CaliberData.Data = mDB.Data
+        Dim checks As New List(Of Long)
+        For Each amount In {300D, 45.5D}
+            Dim pmt As New Payment(d.ConnectionString, d.URL, d.ConnectionType, 1, False, AlmeVo.Enums.PaymentTypes.Check)
+            pmt.ClientID = 1
+            pmt.PaymentGLAccountID1 = 1
+            pmt.PayeeType = AlmeVo.Enums.ObjectTypes.Vendor
+            pmt.PayeeID = 1
+            pmt.PayeeName = "Greenway Landscaping"
+            pmt.Amount = amount
+            pmt.PaymentDate = New Date(2026, 3, 10)
+            pmt.Invoices.Add(inv)
+            Assert.True(pmt.SaveNoPost(d, er), er)
+            checks.Add(pmt.PostedCheckNumber)
+            Dim line As InvoiceLineItem = inv.LineItems.Cast(Of InvoiceLineItem).Single(Function(l) l.Amount = amount)
+            Dim applied As New AppliedPaymentAP(d.ConnectionString, d.URL, d.ConnectionType, 1) With {
+                .PaymentID = pmt.PaymentID, .InvoiceID = inv.InvoiceID, .LineItemID = line.LineItemID, .PaymentGLAccount = 1, .CostCenterID = line.CostCenterID, .Amount = amount}
+            Assert.True(applied.Save(er), er)
+        Next
+        ' Checks of one account are numbered in series, from its starting number (1001) on.
+        Assert.True(checks(0) >= 1001)
+        Assert.Equal(checks(0) + 1, checks(1))
+        Assert.All(Reload(inv.InvoiceID).LineItems.Cast(Of InvoiceLineItem), Sub(l) Assert.Equal(0D, CDec(l.RemainingBalance)))
+
+        ' The payment viewer lists them for the account (the arguments as frmPaymentViewer sends them).
+        Dim ds As New DataSet
+        Assert.True(d.SelectFill("EXEC LoadAllPaymentsAP 1, 0, '20260301 00:00:00', '20260331 23:59:59', 0, 1, 0, 0, 1", "Payments", ds, er), er)
+        Dim listed = ds.Tables("Payments").Rows.Cast(Of DataRow).Select(Function(r) New Payment(r, d.ConnectionString, d.URL, d.ConnectionType, 1)).Where(Function(p) checks.Contains(p.CheckNumber)).ToList()
+        Assert.Equal({300D, 45.5D}, listed.OrderBy(Function(p) p.CheckNumber).Select(Function(p) p.Amount).ToArray())
+        Assert.Equal("77 Meadow Rd", listed(0).PayeeAddress.Address1)
+    End Sub
+    <Fact>
+    Public Sub AMemorizedInvoice_IsListedByTheRecurringInvoicesFilter_WithItsCategory()
+        Dim inv As Invoice = NewInvoice("PJ-500")
+        inv.Recurring = True
+        inv.RecInvCategoryID = 2
+        inv.SchFrequency = 3
+        Dim er As String = ""
+        Assert.True(inv.Save(er), er)
+        ' The description falls back to the first line's when none is given.
+        Assert.Equal("Mowing", inv.RecurringDescription)
+
+        ' The filter text as frmRecurringInvoices builds it for one association and one category.
+        Dim ds As New DataSet
+        Assert.True(mDB.Data.SelectFill("EXEC LoadAllRecurringInvoices " & AlmeVo.xNullFunctions.sNull(" AND (i.ClientID = 1) AND (i.RecInvCategoryID = 2)", 1), "Inv", ds, er), er)
+        Dim row As DataRow = ds.Tables("Inv").Rows.Cast(Of DataRow).Single(Function(r) CInt(r("InvoiceID")) = inv.InvoiceID)
+        Assert.Equal("Willow Creek HOA|Greenway Landscaping|Landscaping|345.5", row("ClientName") & "|" & row("Payee") & "|" & row("Category") & "|" & CDec(row("InvoiceTotal")).ToString("0.##"))
+    End Sub
+    <Fact>
+    Public Sub VoidingACashInvoice_MarksItVoided_FreesItsVendorCredits_AndIsDoneOnce()
+        Dim inv As Invoice = NewInvoice("PJ-600")
+        Dim er As String = ""
+        Assert.True(inv.Save(er), er)
+        Dim d As CaliberData.Data = mDB.Data
+        Dim memo As New VendorCreditMemo(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.ClientID = 1, .PayeeType = AlmeVo.Enums.ObjectTypes.Vendor, .PayeeID = 1, .Amount = 20D, .EntryDate = New Date(2026, 3, 1)}
+        Assert.True(memo.Save(er), er)
+        Dim line As InvoiceLineItem = inv.LineItems.Cast(Of InvoiceLineItem).First()
+        Assert.True(New VendorCreditApplication(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.CreditMemoID = memo.ID, .InvoiceID = inv.InvoiceID, .LineItemID = line.LineItemID, .AppliedAmount = 20D}.Save(er), er)
+
+        Assert.True(inv.Void(New Date(2026, 3, 15), "Entered twice", er), er)
+        Dim back As Invoice = Reload(inv.InvoiceID)
+        Assert.True(back.Voided)
+        ' The credit the voided invoice used is open again.
+        Dim ds As New DataSet
+        Dim p As OleDb.OleDbParameter() = {AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 1, "@ClientID", ParameterDirection.Input, 0),
+            AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 1, "@PayeeID", ParameterDirection.Input, 0),
+            AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, AlmeVo.Enums.ObjectTypes.Vendor, "@PayeeType", ParameterDirection.Input, 0)}
+        Assert.True(d.ExecuteSPFill("[LoadSpecificVendorInvoiceCredits]", p, "Credits", ds, er), er)
+        Assert.Equal(20D, CDec(ds.Tables("Credits").Rows.Cast(Of DataRow).Single(Function(r) CInt(r("VendorCreditID")) = memo.ID)("OpenBalance")))
+
+        ' A voided invoice is voided once: a second void returns at once, so the log holds one void.
+        Assert.True(back.Void(New Date(2026, 4, 1), "Again", er), er)
+        Dim n As Long = 0
+        Assert.True(d.SelectScalarInteger("SELECT count(*) FROM APLog WHERE Action = 'Void' AND RefID = " & inv.InvoiceID, n, er), er)
+        Assert.Equal(1, n)
+    End Sub
+End Class
+
+' Vendors (vendor management, add vendor): a vendor saved through the program's Vendor class with its
+' assignment to an association, read back as the vendor forms read it (LoadVendor, its assignments).
+Public Class PayablesVendorJobTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Common_Objects.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+    End Sub
+
+    <Fact>
+    Public Sub SavingAVendor_WithAnAssignment_IsLoadedBackWithIt()
+        Dim d As CaliberData.Data = mDB.Data
+        Dim v As New Vendor(d.ConnectionString, d.URL, d.ConnectionType, 1)
+        v.CompanyName = "Clearwater Pools"
+        v.VendorCode = "CLEAR"
+        v.Email = "office@clearwater.example.com"
+        v.Requires1099 = True
+        v.Assignments.Add(New VendorAssignment(0, AlmeVo.Enums.ObjectTypes.Client, 2, VendorAssignment.AssignStates.Assigned) With {.Changed = True})
+        v.AssignmentsChanged = True
+        Dim er As String = ""
+        Assert.True(v.Save(er), er)
+        Assert.True(v.VendorID > 2)
+
+        Dim ds As New DataSet
+        Assert.True(d.SelectFill("EXEC LoadVendor " & v.VendorID, "V", ds, er), er)
+        Dim back As New Vendor(ds.Tables("V").Rows(0), d.ConnectionString, d.URL, d.ConnectionType, 1)
+        Assert.Equal("Clearwater Pools|CLEAR|office@clearwater.example.com|True", back.CompanyName & "|" & back.VendorCode & "|" & back.Email & "|" & back.Requires1099)
+        back.ReloadAssignments()
+        Dim a As VendorAssignment = back.Assignments.Cast(Of VendorAssignment).Single()
+        Assert.Equal("2|Assigned", a.ItemID & "|" & a.AssignState.ToString())
+    End Sub
+
+    ' 1099s: an adjustment of a vendor's 1099 amount at an association, saved and listed back with the vendor;
+    ' a deleted one drops out.
+    <Fact>
+    Public Sub A1099Adjustment_IsListedWithTheVendor_UntilDeleted()
+        Dim d As CaliberData.Data = mDB.Data
+        Dim adj As New Vendor1099(d.ConnectionString, d.URL, d.ConnectionType, 1)
+        adj.VendorID = 2
+        adj.ClientID = 2
+        adj.Amount = 125D
+        adj.PostingDate = New Date(2026, 12, 31)
+        adj.Description = "Paid outside AP"
+        Dim er As String = ""
+        Assert.True(adj.Save(er), er)
+
+        Dim ds As New DataSet
+        Assert.True(d.SelectFill("EXEC LoadVendor 2", "V", ds, er), er)
+        Dim v As New Vendor(ds.Tables("V").Rows(0), d.ConnectionString, d.URL, d.ConnectionType, 1)
+        Dim back As Vendor1099 = v.Vendor1099s.Single()
+        Assert.Equal("Harbor View Rentals|125|Paid outside AP", back.ClientName & "|" & back.Amount.ToString("0.##") & "|" & back.Description)
+
+        back.IsDeleted = True
+        Assert.True(back.Save(er), er)
+        v.LoadVendor1099s(er)
+        Assert.Empty(v.Vendor1099s.Where(Function(x) x.Description = "Paid outside AP"))
+    End Sub
+End Class
+
+' Vendor credits: a credit saved through the program's VendorCreditMemo, partly applied to an invoice
+' line (VendorCreditApplication), listed back for its payee as the vendor credits form lists it.
+Public Class PayablesVendorCreditJobTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Common_Objects.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+    End Sub
+
+    <Fact>
+    Public Sub ACreditAppliedInPart_IsListedForItsPayee_WithWhatRemainsOpen()
+        Dim d As CaliberData.Data = mDB.Data
+        Dim memo As New VendorCreditMemo(d.ConnectionString, d.URL, d.ConnectionType, 1)
+        memo.ClientID = 2
+        memo.PayeeType = AlmeVo.Enums.ObjectTypes.Vendor
+        memo.PayeeID = 2
+        memo.Amount = 80D
+        memo.Description = "Returned fixtures"
+        memo.EntryDate = New Date(2026, 2, 1)
+        memo.CreditGLAccountID = 17
+        memo.DebitGLAccountID = 13
+        Dim er As String = ""
+        Assert.True(memo.Save(er), er)
+        Dim app As New VendorCreditApplication(d.ConnectionString, d.URL, d.ConnectionType, 1)
+        app.CreditMemoID = memo.ID
+        app.InvoiceID = 2
+        app.LineItemID = 2
+        app.AppliedAmount = 30D
+        Assert.True(app.Save(er), er)
+
+        Dim ds As New DataSet
+        Dim p As OleDb.OleDbParameter() = {AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 2, "@ClientID", ParameterDirection.Input, 0),
+            AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 2, "@PayeeID", ParameterDirection.Input, 0),
+            AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, AlmeVo.Enums.ObjectTypes.Vendor, "@PayeeType", ParameterDirection.Input, 0)}
+        Assert.True(d.ExecuteSPFill("[LoadSpecificVendorInvoiceCredits]", p, "Credits", ds, er), er)
+        Dim row As DataRow = ds.Tables("Credits").Rows.Cast(Of DataRow).Single()
+        Dim back As New VendorCreditMemo(row, d.ConnectionString, d.URL, d.ConnectionType, 1)
+        Assert.Equal("Returned fixtures|80|Bright Spark Electric", back.Description & "|" & back.Amount.ToString("0.##") & "|" & back.PayeeName)
+        Assert.Equal(50D, CDec(row("OpenBalance")))
+    End Sub
+End Class
+
+' The invoice entry form (NewInvoiceEntryToolStripMenuItem, the invoice viewer's open): built as frmMain
+' builds it for an invoice of the sample book, it holds that invoice.
+Public Class PayablesInvoiceEntryFormTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Common_Objects.Globals.DT = mDB.Data
+        ' The part's Globals module is Friend; its DT is the connection the form uses.
+        GetType(AP___Invoice_Entry.frmInvoiceEntry).Assembly.GetType("AP___Invoice_Entry.Globals").GetProperty("DT").SetValue(Nothing, mDB.Data)
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+    End Sub
+
+    <Fact>
+    Public Sub OpeningASampleInvoice_HoldsIt()
+        Dim failure As Exception = Nothing
+        Dim t As New Threading.Thread(Sub()
+                                          Try
+                                              Using f As New AP___Invoice_Entry.frmInvoiceEntry(0, 0, 1, SharedObjects.Globals.gUsr, False, Nothing)
+                                                  Dim inv = CType(GetType(AP___Invoice_Entry.frmInvoiceEntry).GetField("curInvoice", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), Invoice)
+                                                  Assert.Equal("GL-1001|1|Willow Creek HOA|450", inv.InvoiceNumber & "|" & inv.PayeeID & "|" & inv.ClientName & "|" & inv.Amount.ToString("0.##"))
+                                              End Using
+                                          Catch ex As Exception
+                                              failure = ex
+                                          End Try
+                                      End Sub)
+        t.SetApartmentState(Threading.ApartmentState.STA)
+        t.Start()
+        t.Join()
+        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
+    End Sub
 End Class
