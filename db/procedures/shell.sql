@@ -862,3 +862,37 @@ CREATE OR REPLACE FUNCTION LoadCaliberWebSettingsForContactGroup(ContactGroupID 
 LANGUAGE sql STABLE AS $$
   SELECT * FROM CaliberWebContactGroupSettings s WHERE s.GroupID = $1 ORDER BY s.SettingID
 $$;
+
+-- ===== Company settings lists and logs =====
+
+-- frmManagementCompanySettings: [LoadLanguages] -> LanguageId, Name, ShowOrder, Available.
+CREATE OR REPLACE FUNCTION LoadLanguages() RETURNS TABLE (LanguageId integer, Name varchar, ShowOrder integer, Available boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT l.LanguageId, l.Name, l.ShowOrder, l.Available FROM Languages l ORDER BY l.ShowOrder, l.Name
+$$;
+
+-- Data.GroupCostCenters: "EXEC [LoadGroupCostCenters]" -> GroupID, CostCenterID of each group.
+CREATE OR REPLACE FUNCTION LoadGroupCostCenters() RETURNS TABLE (GroupID integer, CostCenterID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT g.GroupID, g.CostCenterID FROM Groups g WHERE NOT g.IsDeleted ORDER BY g.GroupID
+$$;
+
+-- frmMain (lockbox import): "EXEC [LoadUnitAccountDisplayNames] <ClientID>" -> UnitAccountID, DisplayName of the client's
+-- accounts (the primary contact's name).
+CREATE OR REPLACE FUNCTION LoadUnitAccountDisplayNames(ClientID integer) RETURNS TABLE (UnitAccountID integer, DisplayName text)
+LANGUAGE sql STABLE AS $$
+  SELECT a.UnitAccountID, (SELECT COALESCE(c.DisplayName, trim(COALESCE(c.FirstName, '') || ' ' || COALESCE(c.LastName, '')))
+                           FROM LinkContactToUnitAccount l JOIN Contacts c ON c.ContactID = l.ContactID
+                           WHERE l.UnitAccountID = a.UnitAccountID AND NOT l.IsDeleted ORDER BY l.IsPrimary DESC, c.ContactID LIMIT 1)::text
+  FROM UnitAccounts a WHERE a.ClientID = $1 AND NOT a.IsDeleted ORDER BY a.UnitAccountID
+$$;
+
+-- ErrorReporting.Functions: [InsertGeneralErrorLog] @RefType, @RefID, @ErrorMessage, @StackTrace, @AdditionalInfo, @UserID,
+-- @MachineName, @MachineUser records the error.
+CREATE OR REPLACE FUNCTION InsertGeneralErrorLog(RefType integer, RefID integer, ErrorMessage text, StackTrace text, AdditionalInfo text,
+  UserID integer, MachineName varchar, MachineUser varchar) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO GeneralErrorLog (RefType, RefID, ErrorMessage, StackTrace, AdditionalInfo, UserID, MachineName, MachineUser)
+  VALUES ($1, $2, $3, $4, $5, $6, $7, $8)
+$$;
+

@@ -173,3 +173,19 @@ ALTER TABLE AccountTypes ADD COLUMN IF NOT EXISTS AccountType varchar(50);
 
 -- Each client's map type (frmMappingTypes).
 ALTER TABLE Clients ADD COLUMN IF NOT EXISTS MapType integer NOT NULL DEFAULT 0;
+
+ALTER TABLE Languages ADD COLUMN IF NOT EXISTS Name varchar(100);
+ALTER TABLE Languages ADD COLUMN IF NOT EXISTS ShowOrder integer NOT NULL DEFAULT 0;
+ALTER TABLE Languages ADD COLUMN IF NOT EXISTS Available boolean NOT NULL DEFAULT false;
+
+-- Errors the program reports through InsertGeneralErrorLog (081 ErrorReporting).
+CREATE TABLE IF NOT EXISTS GeneralErrorLog (GeneralErrorLogID serial PRIMARY KEY);
+ALTER TABLE GeneralErrorLog ADD COLUMN IF NOT EXISTS RefType integer;
+ALTER TABLE GeneralErrorLog ADD COLUMN IF NOT EXISTS RefID integer;
+ALTER TABLE GeneralErrorLog ADD COLUMN IF NOT EXISTS ErrorMessage text;
+ALTER TABLE GeneralErrorLog ADD COLUMN IF NOT EXISTS StackTrace text;
+ALTER TABLE GeneralErrorLog ADD COLUMN IF NOT EXISTS AdditionalInfo text;
+ALTER TABLE GeneralErrorLog ADD COLUMN IF NOT EXISTS UserID integer;
+ALTER TABLE GeneralErrorLog ADD COLUMN IF NOT EXISTS MachineName varchar(100);
+ALTER TABLE GeneralErrorLog ADD COLUMN IF NOT EXISTS MachineUser varchar(100);
+ALTER TABLE GeneralErrorLog ADD COLUMN IF NOT EXISTS LogDate timestamp NOT NULL DEFAULT LOCALTIMESTAMP;
