@@ -896,3 +896,20 @@ LANGUAGE sql AS $$
   VALUES ($1, $2, $3, $4, $5, $6, $7, $8)
 $$;
 
+
+-- frmMgmtClientListing / frmBillingPreviewDX: "EXEC LoadClientsNew <DivisionID>, <ClientID>, <UserID>" -> the clients' rows
+-- (ClientID, ClientName, ParentType, ParentID, Inactive ...), all of them for 0, 0.
+CREATE OR REPLACE FUNCTION LoadClientsNew(DivisionID integer, ClientID integer, UserID integer) RETURNS SETOF Clients
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Clients c WHERE NOT c.IsDeleted AND ($1 = 0 OR c.DivisionID = $1) AND ($2 = 0 OR c.ClientID = $2) ORDER BY c.ClientName
+$$;
+
+-- frmSearch.LoadCustomFieldSearchTypes: "EXEC [LoadCFSearchTypes]" -> each search type with the custom fields under it
+-- (SearchTypeID, SearchTypeName, CFID, CFDisplayName, CFDataType; no data row: CFDataID, CFValue, RefID, RefType empty).
+CREATE OR REPLACE FUNCTION LoadCFSearchTypes()
+RETURNS TABLE (SearchTypeID integer, SearchTypeName varchar, CFID integer, CFDisplayName text, CFDataType integer, CFDataID integer, CFValue text,
+  RefID integer, RefType integer)
+LANGUAGE sql STABLE AS $$
+  SELECT s.ID, s.SearchTypeName, t.ID, t.CFDisplayName, t.CFDataType, NULL::integer, NULL::text, NULL::integer, NULL::integer
+  FROM CFSearchTypes s JOIN CFTypes t ON t.CFSearchTypeID = s.ID AND NOT t.IsDeleted WHERE NOT s.IsDeleted ORDER BY s.SearchTypeName, t.CFDisplayName
+$$;
