@@ -120,4 +120,24 @@ Public Class PaymentsJobTests
                      ds.Tables("Interest").Rows.Cast(Of DataRow).Select(Function(r) r("AccountNumber") & "|" & CDec(r("Amount")).ToString("0.00") & "|" & r("PostingCodeID")).OrderBy(Function(x) x).ToArray())
     End Sub
 
+    ' Pending ACH (frmACHPendingBatches): a generated NACHA batch not yet posted is listed with its
+    ' bank, its total and count, and what of it is still unposted; a committed batch is not listed.
+    <Fact>
+    Public Sub PendingACH_ListsTheUncommittedBatchesWithTheirTotals()
+        Exec("DELETE FROM ACHBatchPayments; DELETE FROM ACHBatch; " &
+             "INSERT INTO ACHBatch (ACHBatchID, ACHBatchName, ACHBatchDate, ACHFileTime, BankID, CreatedBy) VALUES (1, 'ACH 2026-03-01', '2026-03-01', '0900', 1, 1), (2, 'ACH 2026-02-01', '2026-02-01', '0900', 1, 1); " &
+             "UPDATE ACHBatch SET Committed = true WHERE ACHBatchID = 2; " &
+             "INSERT INTO ACHBatchPayments (ACHBatchID, ClientID, UnitAccountID, TAcctID, PostingCodeID, PostingDate, ARTransactionID, Amount, Committed) VALUES " &
+             "(1, 1, 2, 1, 3, '2026-03-01', 2, 50, false), (1, 1, 3, 1, 3, '2026-03-01', 3, 150, true), (2, 1, 1, 1, 3, '2026-02-01', 1, 150, true)")
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmACHPendingBatches(SharedObjects.Globals.gUsr, False)
+                        Assert.True(CBool(GetType(Caliber.frmACHPendingBatches).GetMethod("LoadList", Any).Invoke(f, Nothing)))
+                        Dim grid = CType(GetType(Caliber.frmACHPendingBatches).GetField("_dgACHBatches", Any).GetValue(f), DataGridView)
+                        Dim row = Assert.Single(grid.Rows.Cast(Of DataGridViewRow))
+                        Assert.Equal(1, CInt(CType(row.Tag, DataRow)("ACHBatchID")))
+                        Assert.Equal("First Community Bank|$200.00|2|$50.00|1", String.Join("|", row.Cells(0).Value, row.Cells(4).Value, row.Cells(5).Value, row.Cells(6).Value, row.Cells(7).Value))
+                    End Using
+                End Sub)
+    End Sub
+
 End Class
