@@ -24,8 +24,8 @@ namespace System.Data.OleDb
 
         private sealed class Tok
         {
-            public K Kind; public string Text;
-            public Tok(K kind, string text) { Kind = kind; Text = text; }
+            public K Kind; public string Text, Written;
+            public Tok(K kind, string text) { Kind = kind; Text = Written = text; }
             public bool Is(string word) => Kind == K.Word && string.Equals(Text, word, StringComparison.OrdinalIgnoreCase);
             public bool IsSym(string s) => Kind == K.Sym && Text == s;
             public override string ToString() => Text;
@@ -70,13 +70,20 @@ namespace System.Data.OleDb
             return string.Concat(t.Select(x => x.Text));
         }
 
-        /// <summary>How a stored procedure call is sent: a set-returning function call with the input parameters in order.</summary>
+        /// <summary>How a stored procedure call is sent: a set-returning function call with the input parameters in order.
+        /// PostgreSQL takes at most 100 arguments: a call with more hands them over as one text array
+        /// (the function declares VARIADIC text[] and casts each element).</summary>
         public static string ProcedureCall(string name, string[] argumentNames, Func<string, bool> procedureExists)
         {
             var n = ProcedureName(name);
             if (!procedureExists(n)) throw NotFound(name);
+            if (argumentNames.Length > MaxArguments)
+                return "SELECT * FROM " + n + "(VARIADIC ARRAY[" + string.Join(", ", argumentNames.Select(a => a + "::text")) + "])";
             return "SELECT * FROM " + n + "(" + string.Join(", ", argumentNames) + ")";
         }
+
+        /// <summary>The most arguments a PostgreSQL function takes.</summary>
+        public const int MaxArguments = 100;
 
         /// <summary>The name as the database holds it: no brackets or dbo., lower case.</summary>
         public static string ProcedureName(string name)
@@ -123,7 +130,7 @@ namespace System.Data.OleDb
                     i++;
                     var sb = new StringBuilder();
                     while (i < s.Length) { if (s[i] == close) { if (At(s, i + 1, close)) { sb.Append(close); i += 2; } else { i++; break; } } else sb.Append(s[i++]); }
-                    list.Add(new Tok(K.QIdent, "\"" + sb.ToString().Replace("\"", "\"\"").ToLowerInvariant() + "\""));
+                    list.Add(new Tok(K.QIdent, "\"" + sb.ToString().Replace("\"", "\"\"").ToLowerInvariant() + "\"") { Written = s.Substring(start, i - start) });
                     continue;
                 }
                 if (c == '@' || char.IsLetter(c) || c == '_' || c == '#')
@@ -321,7 +328,7 @@ namespace System.Data.OleDb
                 int nameEnd = n;
                 while (Next(t, nameEnd + 1) < t.Count && t[Next(t, nameEnd + 1)].IsSym(".") && Next(t, Next(t, nameEnd + 1) + 1) < t.Count)
                     nameEnd = Next(t, Next(t, nameEnd + 1) + 1);
-                var written = string.Concat(t.Skip(n).Take(nameEnd - n + 1).Select(y => y.Text));
+                var written = string.Concat(t.Skip(n).Take(nameEnd - n + 1).Select(y => y.Written));
                 var name = ProcedureName(written);
                 if (!procedureExists(name)) throw NotFound(written);
 

@@ -1,0 +1,219 @@
+Imports System.Data
+Imports APClasses
+Imports Xunit
+
+' AP invoice entry on the local database: an invoice with lines coded to GL accounts and cost
+' centers, saved through the program's Invoice class, read back as the entry form reads it
+' (LoadInvoiceFromID, LoadInvoiceLineItems), then approved.
+Public Class PayablesInvoiceJobTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Common_Objects.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+    End Sub
+
+    Private Function NewInvoice(number As String) As Invoice
+        Dim d As CaliberData.Data = mDB.Data
+        Dim inv As New Invoice(d.ConnectionString, d.URL, d.ConnectionType, 1)
+        inv.ClientID = 1
+        inv.PayeeType = AlmeVo.Enums.ObjectTypes.Vendor
+        inv.PayeeID = 1
+        inv.InvoiceNumber = number
+        inv.InvoiceDate = New Date(2026, 3, 2)
+        inv.DueDate = New Date(2026, 4, 1)
+        inv.PaymentGLAccountID1 = 1
+        For Each line In {New With {.Desc = "Mowing", .Amount = 300D, .Account = 8, .CC = 1}, New With {.Desc = "Pond pump power", .Amount = 45.5D, .Account = 9, .CC = 2}}
+            Dim li As New InvoiceLineItem(d.ConnectionString, d.URL, d.ConnectionType, 1)
+            li.Description = line.Desc
+            li.Amount = line.Amount
+            li.Quantity = 1
+            li.UnitPrice = line.Amount
+            li.ExpenseGLAccountID = line.Account
+            li.CostCenterID = line.CC
+            li.PostingDate = inv.InvoiceDate
+            inv.LineItems.Add(li)
+        Next
+        Return inv
+    End Function
+
+    Private Function Reload(id As Integer) As Invoice
+        Dim ds As New DataSet, er As String = ""
+        Assert.True(mDB.Data.SelectFill("EXEC LoadInvoiceFromID " & id, "Inv", ds, er), er)
+        Assert.True(mDB.Data.SelectFill("EXEC LoadInvoiceLineItems " & id, "ILI", ds, er), er)
+        Dim d As CaliberData.Data = mDB.Data
+        Dim inv As New Invoice(ds.Tables("Inv").Rows(0), d.ConnectionString, d.URL, d.ConnectionType, 1)
+        For Each r As DataRow In ds.Tables("ILI").Rows
+            inv.LineItems.Add(New InvoiceLineItem(d.ConnectionString, d.URL, d.ConnectionType, 1, r))
+        Next
+        Return inv
+    End Function
+
+    <Fact>
+    Public Sub SavingAnInvoice_WritesHeaderAndCodedLines_ThatTheEntryFormLoadsBack()
+        Dim inv As Invoice = NewInvoice("PJ-100")
+        Dim er As String = ""
+        Assert.True(inv.Save(er), er)
+        Assert.True(inv.InvoiceID > 2)
+
+        Dim back As Invoice = Reload(inv.InvoiceID)
+        Assert.Equal("PJ-100|1|Willow Creek HOA|4", back.InvoiceNumber & "|" & back.PayeeID & "|" & back.ClientName & "|" & back.APAccountID)
+        Assert.Equal(345.5D, back.Amount)
+        Assert.Equal({"Mowing 300 8 1", "Pond pump power 45.5 9 2"},
+                     back.LineItems.Cast(Of InvoiceLineItem).Select(Function(l) l.Description & " " & l.Amount.ToString("0.##") & " " & l.ExpenseGLAccountID & " " & l.CostCenterID).ToArray())
+        Assert.Equal(345.5D, back.LineItems.Cast(Of InvoiceLineItem).Sum(Function(l) CDec(l.RemainingBalance)))
+    End Sub
+
+    <Fact>
+    Public Sub ApprovingAnInvoice_RecordsTheApproverAndTheFlag()
+        Dim inv As Invoice = NewInvoice("PJ-200")
+        Dim er As String = ""
+        Assert.True(inv.Save(er), er)
+        Dim back As Invoice = Reload(inv.InvoiceID)
+        back.APApproved = True
+        back.APApprovedDate = New Date(2026, 3, 3)
+        Dim d As CaliberData.Data = mDB.Data
+        back.PendingApprovals.Add(New Approval(d.ConnectionString, d.URL, d.ConnectionType, 1) With {
+            .ApproverType = Approval.ApproverTypes.AP, .ApproverID = 1, .ApproverName = "Pat Manager", .ApprovalDate = New Date(2026, 3, 3), .State = AlmeVo.Enums.ObjectStates.New_})
+        Assert.True(back.Save(er), er)
+
+        Dim again As Invoice = Reload(inv.InvoiceID)
+        Assert.True(again.APApproved)
+        Assert.Equal(New Date(2026, 3, 3), again.APApprovedDate)
+        Dim ds As New DataSet
+        Assert.True(d.SelectFill("SELECT * FROM APApprovals WHERE IsDeleted = 0 AND InvoiceID = " & inv.InvoiceID & " AND ApproverType = 0 ORDER BY ApprovalDate", "A", ds, er), er)
+        Assert.Equal("Pat Manager", ds.Tables("A").Rows.Cast(Of DataRow).Single()("ApproverName"))
+    End Sub
+    <Fact>
+    Public Sub PayingAnInvoice_TakesTheNextCheckOfTheAccount_AndLeavesNothingOwing()
+        Dim inv As Invoice = NewInvoice("PJ-400")
+        Dim er As String = ""
+        Assert.True(inv.Save(er), er)
+        Dim d As CaliberData.Data = mDB.Data
+        Dim checks As New List(Of Long)
+        For Each amount In {300D, 45.5D}
+            Dim pmt As New Payment(d.ConnectionString, d.URL, d.ConnectionType, 1, False, AlmeVo.Enums.PaymentTypes.Check)
+            pmt.ClientID = 1
+            pmt.PaymentGLAccountID1 = 1
+            pmt.PayeeType = AlmeVo.Enums.ObjectTypes.Vendor
+            pmt.PayeeID = 1
+            pmt.PayeeName = "Greenway Landscaping"
+            pmt.Amount = amount
+            pmt.PaymentDate = New Date(2026, 3, 10)
+            pmt.Invoices.Add(inv)
+            Assert.True(pmt.SaveNoPost(d, er), er)
+            checks.Add(pmt.PostedCheckNumber)
+            Dim line As InvoiceLineItem = inv.LineItems.Cast(Of InvoiceLineItem).Single(Function(l) l.Amount = amount)
+            Dim applied As New AppliedPaymentAP(d.ConnectionString, d.URL, d.ConnectionType, 1) With {
+                .PaymentID = pmt.PaymentID, .InvoiceID = inv.InvoiceID, .LineItemID = line.LineItemID, .PaymentGLAccount = 1, .CostCenterID = line.CostCenterID, .Amount = amount}
+            Assert.True(applied.Save(er), er)
+        Next
+        ' Checks of one account are numbered in series, from its starting number (1001) on.
+        Assert.True(checks(0) >= 1001)
+        Assert.Equal(checks(0) + 1, checks(1))
+        Assert.All(Reload(inv.InvoiceID).LineItems.Cast(Of InvoiceLineItem), Sub(l) Assert.Equal(0D, CDec(l.RemainingBalance)))
+    End Sub
+    <Fact>
+    Public Sub AMemorizedInvoice_IsListedByTheRecurringInvoicesFilter_WithItsCategory()
+        Dim inv As Invoice = NewInvoice("PJ-500")
+        inv.Recurring = True
+        inv.RecInvCategoryID = 2
+        inv.SchFrequency = 3
+        Dim er As String = ""
+        Assert.True(inv.Save(er), er)
+        ' The description falls back to the first line's when none is given.
+        Assert.Equal("Mowing", inv.RecurringDescription)
+
+        ' The filter text as frmRecurringInvoices builds it for one association and one category.
+        Dim ds As New DataSet
+        Assert.True(mDB.Data.SelectFill("EXEC LoadAllRecurringInvoices " & AlmeVo.xNullFunctions.sNull(" AND (i.ClientID = 1) AND (i.RecInvCategoryID = 2)", 1), "Inv", ds, er), er)
+        Dim row As DataRow = ds.Tables("Inv").Rows.Cast(Of DataRow).Single(Function(r) CInt(r("InvoiceID")) = inv.InvoiceID)
+        Assert.Equal("Willow Creek HOA|Greenway Landscaping|Landscaping|345.5", row("ClientName") & "|" & row("Payee") & "|" & row("Category") & "|" & CDec(row("InvoiceTotal")).ToString("0.##"))
+    End Sub
+End Class
+
+' Vendors (vendor management, add vendor): a vendor saved through the program's Vendor class with its
+' assignment to an association, read back as the vendor forms read it (LoadVendor, its assignments).
+Public Class PayablesVendorJobTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Common_Objects.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+    End Sub
+
+    <Fact>
+    Public Sub SavingAVendor_WithAnAssignment_IsLoadedBackWithIt()
+        Dim d As CaliberData.Data = mDB.Data
+        Dim v As New Vendor(d.ConnectionString, d.URL, d.ConnectionType, 1)
+        v.CompanyName = "Clearwater Pools"
+        v.VendorCode = "CLEAR"
+        v.Email = "office@clearwater.example.com"
+        v.Requires1099 = True
+        v.Assignments.Add(New VendorAssignment(0, AlmeVo.Enums.ObjectTypes.Client, 2, VendorAssignment.AssignStates.Assigned) With {.Changed = True})
+        v.AssignmentsChanged = True
+        Dim er As String = ""
+        Assert.True(v.Save(er), er)
+        Assert.True(v.VendorID > 2)
+
+        Dim ds As New DataSet
+        Assert.True(d.SelectFill("EXEC LoadVendor " & v.VendorID, "V", ds, er), er)
+        Dim back As New Vendor(ds.Tables("V").Rows(0), d.ConnectionString, d.URL, d.ConnectionType, 1)
+        Assert.Equal("Clearwater Pools|CLEAR|office@clearwater.example.com|True", back.CompanyName & "|" & back.VendorCode & "|" & back.Email & "|" & back.Requires1099)
+        back.ReloadAssignments()
+        Dim a As VendorAssignment = back.Assignments.Cast(Of VendorAssignment).Single()
+        Assert.Equal("2|Assigned", a.ItemID & "|" & a.AssignState.ToString())
+    End Sub
+End Class
+
+' Vendor credits: a credit saved through the program's VendorCreditMemo, partly applied to an invoice
+' line (VendorCreditApplication), listed back for its payee as the vendor credits form lists it.
+Public Class PayablesVendorCreditJobTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Common_Objects.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+    End Sub
+
+    <Fact>
+    Public Sub ACreditAppliedInPart_IsListedForItsPayee_WithWhatRemainsOpen()
+        Dim d As CaliberData.Data = mDB.Data
+        Dim memo As New VendorCreditMemo(d.ConnectionString, d.URL, d.ConnectionType, 1)
+        memo.ClientID = 2
+        memo.PayeeType = AlmeVo.Enums.ObjectTypes.Vendor
+        memo.PayeeID = 2
+        memo.Amount = 80D
+        memo.Description = "Returned fixtures"
+        memo.EntryDate = New Date(2026, 2, 1)
+        memo.CreditGLAccountID = 17
+        memo.DebitGLAccountID = 13
+        Dim er As String = ""
+        Assert.True(memo.Save(er), er)
+        Dim app As New VendorCreditApplication(d.ConnectionString, d.URL, d.ConnectionType, 1)
+        app.CreditMemoID = memo.ID
+        app.InvoiceID = 2
+        app.LineItemID = 2
+        app.AppliedAmount = 30D
+        Assert.True(app.Save(er), er)
+
+        Dim ds As New DataSet
+        Dim p As OleDb.OleDbParameter() = {AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 2, "@ClientID", ParameterDirection.Input, 0),
+            AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 2, "@PayeeID", ParameterDirection.Input, 0),
+            AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, AlmeVo.Enums.ObjectTypes.Vendor, "@PayeeType", ParameterDirection.Input, 0)}
+        Assert.True(d.ExecuteSPFill("[LoadSpecificVendorInvoiceCredits]", p, "Credits", ds, er), er)
+        Dim row As DataRow = ds.Tables("Credits").Rows.Cast(Of DataRow).Single()
+        Dim back As New VendorCreditMemo(row, d.ConnectionString, d.URL, d.ConnectionType, 1)
+        Assert.Equal("Returned fixtures|80|Bright Spark Electric", back.Description & "|" & back.Amount.ToString("0.##") & "|" & back.PayeeName)
+        Assert.Equal(50D, CDec(row("OpenBalance")))
+    End Sub
+End Class
