@@ -610,16 +610,16 @@ CREATE OR REPLACE FUNCTION LoadACHDefinitions(p_unitaccountid integer)
 RETURNS TABLE (ACHDefinitionID integer, UnitAccountID integer, Name varchar, ContactID integer, AccountType integer, RoutingNumber varchar, AccountNumber varchar,
                IsActive boolean, BankName varchar, IsApiUser boolean, UserName varchar, CreatedBy integer)
 LANGUAGE sql AS $$
-  SELECT d.ACHDefID, d.UnitAccountID, COALESCE(d.Name, d.NameOnAccount), d.ContactID, d.AccountType, d.RoutingNumber, d.AccountNumber, COALESCE(d.IsActive, true),
+  SELECT d.ACHDefinitionID, d.UnitAccountID, d.Name, d.ContactID, d.AccountType, d.RoutingNumber, d.AccountNumber, COALESCE(d.IsActive, true),
          d.BankName, COALESCE(d.IsApiUser, false), d.UserName, d.CreatedBy
-  FROM ACHDefinitions d WHERE d.UnitAccountID = p_unitaccountid AND NOT COALESCE(d.IsDeleted, false) ORDER BY 3, d.ACHDefID;
+  FROM ACHDefinitions d WHERE d.UnitAccountID = p_unitaccountid AND NOT COALESCE(d.IsDeleted, false) ORDER BY d.Name, d.ACHDefinitionID;
 $$;
 
 -- frmACHDefinitions (Delete): the definition and its payment plans leave the lists.
 CREATE OR REPLACE FUNCTION DeleteACHDefinition(p_achdefinitionid integer, p_userid integer)
 RETURNS void LANGUAGE sql AS $$
-  UPDATE ACHPaymentPlans SET IsDeleted = true, IsActive = false WHERE ACHDefID = p_achdefinitionid;
-  UPDATE ACHDefinitions SET IsDeleted = true, IsActive = false, LastModified = LOCALTIMESTAMP, ModifiedBy = p_userid WHERE ACHDefID = p_achdefinitionid;
+  UPDATE ACHPaymentPlans SET IsDeleted = true, IsActive = false WHERE ACHDefinitionID = p_achdefinitionid;
+  UPDATE ACHDefinitions SET IsDeleted = true, IsActive = false, LastModified = LOCALTIMESTAMP, ModifiedBy = p_userid WHERE ACHDefinitionID = p_achdefinitionid;
 $$;
 
 -- frmRefund: how many active ACH definitions a homeowner account has.
@@ -641,9 +641,9 @@ $$;
 CREATE OR REPLACE FUNCTION LoadClientACHDefinitions(p_clientid integer, p_validdate timestamp)
 RETURNS TABLE (UnitAccountID integer, ACHDefinitionID integer, ACHPaymentPlanID integer, PostingCodeID integer, TAcctID integer)
 LANGUAGE sql AS $$
-  SELECT d.UnitAccountID, d.ACHDefID, p.PaymentPlanID, p.PostingCodeID, p.TAcctID
+  SELECT d.UnitAccountID, d.ACHDefinitionID, p.ACHPaymentPlanID, p.PostingCodeID, p.TAcctID
   FROM ACHDefinitions d JOIN UnitAccounts ua ON ua.UnitAccountID = d.UnitAccountID
-  JOIN ACHPaymentPlans p ON p.ACHDefID = d.ACHDefID AND COALESCE(p.IsActive, true) AND NOT COALESCE(p.IsDeleted, false)
+  JOIN ACHPaymentPlans p ON p.ACHDefinitionID = d.ACHDefinitionID AND COALESCE(p.IsActive, true) AND NOT COALESCE(p.IsDeleted, false)
   WHERE ua.ClientID = p_clientid AND COALESCE(d.IsActive, true) AND NOT COALESCE(d.IsDeleted, false)
     AND (p_validdate IS NULL OR (COALESCE(p.StartDate, p_validdate) <= p_validdate AND COALESCE(p.EndDate, p_validdate) >= p_validdate))
   ORDER BY d.UnitAccountID;

@@ -288,37 +288,6 @@ CREATE TABLE IF NOT EXISTS PositivePayFileColumnValueReplacements (
   TextToReplace varchar(100)
 );
 
--- A bank's overrides of NACHA header fields (NonStandardACHSetting).
-CREATE TABLE IF NOT EXISTS NonStandardACHSettings (
-  ID serial PRIMARY KEY,
-  BankID integer,
-  RecordType integer,
-  SettingTypeID integer,
-  OverrideValue varchar(100)
-);
-
--- Delinquency processes (DelinquencyProcess(row)); their stages are DelinquencyStages.
-CREATE TABLE IF NOT EXISTS DelinquencyProcesses (
-  ProcessID serial PRIMARY KEY,
-  ProcessName varchar(100),
-  ProcessType integer NOT NULL DEFAULT 0,
-  ProcessOrder integer NOT NULL DEFAULT 0,
-  SingleStepProcess boolean NOT NULL DEFAULT false,
-  CombineFees boolean NOT NULL DEFAULT false,
-  GroupTransactions boolean NOT NULL DEFAULT false,
-  DaysToStartProcess integer NOT NULL DEFAULT 0,
-  MinimumBalance numeric(19,4) NOT NULL DEFAULT 0,
-  MaximumBalance numeric(19,4) NOT NULL DEFAULT 0,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
-
--- Kinds of delinquency fees (DelinquencyFeeType(row)).
-CREATE TABLE IF NOT EXISTS DelinquencyFeeTypes (
-  FeeTypeID serial PRIMARY KEY,
-  FeeTypeName varchar(100),
-  IsDeleted boolean NOT NULL DEFAULT false
-);
-
 -- Reasons a delinquency is processed by hand only (frmManualProcessReason, GetManualReasonID).
 CREATE TABLE IF NOT EXISTS ManualProcessReasons (
   ID serial PRIMARY KEY,
