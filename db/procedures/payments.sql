@@ -11,31 +11,36 @@ DECLARE f regprocedure;
 BEGIN
   FOR f IN SELECT p.oid::regprocedure FROM pg_proc p JOIN pg_namespace n ON n.oid = p.pronamespace
            WHERE n.nspname = current_schema() AND p.proname = ANY (ARRAY[
-             'checkachbatchpost', 'checkallowdepositreopen', 'cleanupsinglestepdelinquencies', 'clearachbatch', 'clearpositivepayfile', 'commitachbatch',
-             'createnewdepositregister', 'createpospayfile', 'deleteachdefinition', 'deletedefaultimportdefinitions', 'deleteinterestrunprocess', 'diag_fixoverapplicationsbyclient',
-             'getachopenbalancesbyclient', 'getachopenbalancesforprocessbyartransactionids', 'getallclientdelinquencystatuses', 'getalldelinquencyletterrecipients', 'getaraccountingbasisforclient', 'getbankdetailsfromlockboxcode',
-             'getbatchreport', 'getclientimportdetail', 'getcorrectpostingdateforcharge', 'getcountnotificationprocesses', 'getcurrentmostadvanceddelstageid', 'getdataforrentalownertransactions',
-             'getdefaultimportdefinitions', 'getdeleteddeposititems', 'getdelinquencyitemcharges', 'getisvalidlockboxbank', 'getlatefeeexceptionsbyclient', 'getlinkedpostingcodesbyip',
+             'abi_getelmeniabankidsfromlockboxcode', 'abi_getlockboxextradatabyassociation', 'abi_getlockboxrecordposted', 'abi_loadlockboxrecordsbybankbatchid', 'abi_loadtransactionaccounts', 'auto_islockboxrecordposted',
+             'auto_isthisbankbatchsuccessful', 'auto_updatebbtransactions', 'autorecitemexists', 'checkachbatchpost', 'checkallowdepositreopen', 'cleanupsinglestepdelinquencies',
+             'clearachbatch', 'clearpositivepayfile', 'commitachbatch', 'createnewdepositregister', 'createpospayfile', 'dat_getbbidsforlockboxreports',
+             'dat_loadbbdataforreport', 'dat_validatebblockboxreports', 'deleteachdefinition', 'deletedefaultimportdefinitions', 'deleteinterestrunprocess', 'diag_fixoverapplicationsbyclient',
+             'elmenia_commititems', 'elmenia_gettpaccounts', 'elmenia_gettpitems', 'elmenia_savenightlytransaction', 'getachopenbalancesbyclient', 'getachopenbalancesforprocessbyartransactionids',
+             'getallclientdelinquencystatuses', 'getalldelinquencyletterrecipients', 'getaraccountingbasisforclient', 'getbankdetailsfromlockboxcode', 'getbatchreport', 'getclientimportdetail',
+             'getcorrectpostingdateforcharge', 'getcountnotificationprocesses', 'getcurrentmostadvanceddelstageid', 'getdataforrentalownertransactions', 'getdefaultimportdefinitions', 'getdeleteddeposititems',
+             'getdelinquencyitemcharges', 'getintegratedbanks', 'getisvalidlockboxbank', 'getlastlockboxrundateforbank', 'getlatefeeexceptionsbyclient', 'getlinkedpostingcodesbyip',
              'getlinkedpostingcodesbylfp', 'getmanualreasonid', 'getnextbatchid', 'getnextsplitlinkid', 'getonetimeachclientsperbank', 'getopendepositid2',
              'getpositivepayfilecolumnsbyoutputtype', 'getpositivepayfileconfigbyoutputtype', 'getpositivepayfileconfigcolumnvaluereplacements', 'getunitaccountitemstoaddtodeposit', 'getvalidationbillingrecords', 'getvalidationfrequency',
-             'getvalidationpostingcodes', 'getvalidationpostingcodesbybank', 'loadachbatchitems', 'loadachdefinitions', 'loadallclientdelinquencyoverrides', 'loadallclientdelinquencyprocessess',
-             'loadalldelinquencystagefeeoverrides', 'loadalldelinquencystages', 'loadappliedpaymentsforopencharges', 'loadapplypaymentspostingcodes', 'loadartransactionsforexistingdelinquency', 'loadclientachdefinitions',
-             'loadclientachtransactionaccounts', 'loadclientcollectionpolicy', 'loadclientdelinquencyprocessess', 'loadclientdelinquencysettings', 'loadclientprocessoverrides', 'loadclientvalidationtransactionaccounts',
-             'loaddelinquencies', 'loaddelinquenciesunitaccount', 'loaddelinquency', 'loaddelinquencyactions', 'loaddelinquencyclientfeetypesettings', 'loaddelinquencyclients',
-             'loaddelinquencyclientsettings', 'loaddelinquencyfeetypes', 'loaddelinquencyopenprocessesbyclient', 'loaddelinquencypastpostings', 'loaddelinquencyprintbatches', 'loaddelinquencyprintbatchitems',
-             'loaddelinquencyprocessestoclosebyclient', 'loaddelinquencystage', 'loaddelinquencystagefeeoverrides', 'loaddelinquencystagemanualstatus', 'loaddelinquencysummarychargesmultiple', 'loaddelinquencysummarydocuments',
-             'loaddelinquencysummarynotes', 'loaddelinquencyvendors', 'loaddepositentrybatch', 'loaddeposits', 'loaddepositslipinfo', 'loaddepositslipsettings',
-             'loadgrouplockboxcodes', 'loadinterestprocess', 'loadinterestprocesses', 'loadlastpaymentdatabyclientbytacct', 'loadlatefeeexceptions', 'loadlinkedruninterestprocesses',
+             'getvalidationpostingcodes', 'getvalidationpostingcodesbybank', 'lasttenbankbatchdatesbybank', 'loadachbatchitems', 'loadachdefinitions', 'loadallclientdelinquencyoverrides',
+             'loadallclientdelinquencyprocessess', 'loadalldelinquencystagefeeoverrides', 'loadalldelinquencystages', 'loadappliedpaymentsforopencharges', 'loadapplypaymentspostingcodes', 'loadartransactionsforexistingdelinquency',
+             'loadbankbatch', 'loadclientachdefinitions', 'loadclientachtransactionaccounts', 'loadclientcollectionpolicy', 'loadclientdelinquencyprocessess', 'loadclientdelinquencysettings',
+             'loadclientprocessoverrides', 'loadclientvalidationtransactionaccounts', 'loaddelinquencies', 'loaddelinquenciesunitaccount', 'loaddelinquency', 'loaddelinquencyactions',
+             'loaddelinquencyclientfeetypesettings', 'loaddelinquencyclients', 'loaddelinquencyclientsettings', 'loaddelinquencyfeetypes', 'loaddelinquencyopenprocessesbyclient', 'loaddelinquencypastpostings',
+             'loaddelinquencyprintbatches', 'loaddelinquencyprintbatchitems', 'loaddelinquencyprocessestoclosebyclient', 'loaddelinquencystage', 'loaddelinquencystagefeeoverrides', 'loaddelinquencystagemanualstatus',
+             'loaddelinquencysummarychargesmultiple', 'loaddelinquencysummarydocuments', 'loaddelinquencysummarynotes', 'loaddelinquencyvendors', 'loaddepositentrybatch', 'loaddeposits',
+             'loaddepositslipinfo', 'loaddepositslipsettings', 'loadgrouplockboxcodes', 'loadinterestprocess', 'loadinterestprocesses', 'loadlastpaymentdatabyclientbytacct',
+             'loadlatefeeexceptions', 'loadlinkedruninterestprocesses', 'loadlockboxcodesforintegratedbank', 'loadlockboxrecord', 'loadlockboxrecordsbybankbatchid', 'loadlockboxreports',
              'loadlockboxverificationdatabyclient', 'loadlockboxverificationdatabyclient_priorownerswithbalanceonly', 'loadmanualreasons', 'loadnonstandardachsettings', 'loadopenbalancesbyclienttodate', 'loadopenchargesbyclientwithappliedinteresttodate',
              'loadopenchargesbyunitaccount', 'loadopendelinquencychargesbyclientandpc', 'loadopendelinquencychargesbyclientshort', 'loadopendelinquencychargesbyunitaccount', 'loadopendepositsformultiple', 'loadpaymentsforpositivepayoutput',
              'loadpendingachbatches', 'loadpendingachpaymentbatches', 'loadpostinginfobyacctnumandlockboxcode', 'loadprimarypaymentpostingcodeforclient', 'loadrentalgrouprentpostingcodes', 'loadrentalgrouprentpostingcodesbyclient',
              'loadunappliedpayments', 'loadunitaccountautoapplydebits', 'loadunitaccountautoapplydebitsbyclient', 'loadunitaccountautoapplydebitsbyunitaccount', 'loadunitaccountpayments', 'loadunitaccountpaymentsbyclient',
-             'loadunitaccountpaymentsbyclientbyartid', 'migratedeposititem', 'payments_ach_batches', 'payments_delinquency_rows', 'payments_deposit_rows', 'payments_lockbox_codes',
-             'payments_open_charges', 'payments_open_debits', 'payments_open_deposits', 'payments_open_items', 'payments_open_payments', 'payments_owner_name',
-             'payments_unitaccount_by_number', 'payments_validation_rows', 'postappliedinterestentry', 'reloaddelinquency', 'reloaddelinquencysummary', 'reopendeposititem',
-             'report_securitydeposits', 'reports_depositlisting', 'saveclientcollectionpolicy', 'savedefaultimportdefinition', 'savedelinquency', 'savedelinquencyprintbatch',
-             'savedelinquencyprintbatchitem', 'saveinterestprocess', 'saveinterestrunprocess', 'savelatefeeprocess', 'savemanualprocessreason', 'savepospayitem',
-             'sched_quavenopositivepay', 'setdelinquencywebaccessbyunitaccount', 'setquavenopospay', 'superadvancedelinquency', 'unitaccountachcount', 'updatestagedisplayorder']) LOOP
+             'loadunitaccountpaymentsbyclientbyartid', 'loadunprocessedlockboxbankbatchesbybankid', 'migratedeposititem', 'payments_ach_batches', 'payments_delinquency_rows', 'payments_deposit_rows',
+             'payments_lockbox_codes', 'payments_lockbox_rows', 'payments_open_charges', 'payments_open_debits', 'payments_open_deposits', 'payments_open_items',
+             'payments_open_payments', 'payments_owner_name', 'payments_unitaccount_by_number', 'payments_validation_rows', 'postappliedinterestentry', 'reloaddelinquency',
+             'reloaddelinquencysummary', 'reopendeposititem', 'report_securitydeposits', 'reports_depositlisting', 'saveclientcollectionpolicy', 'savedefaultimportdefinition',
+             'savedelinquency', 'savedelinquencyprintbatch', 'savedelinquencyprintbatchitem', 'saveinterestprocess', 'saveinterestrunprocess', 'savelatefeeprocess',
+             'savemanualprocessreason', 'savepospayitem', 'sched_quavenopositivepay', 'setdelinquencywebaccessbyunitaccount', 'setquavenopospay', 'superadvancedelinquency',
+             'unitaccountachcount', 'updatestagedisplayorder', 'writetolockboxdocumentstable']) LOOP
     EXECUTE 'DROP FUNCTION ' || f || ' CASCADE';
   END LOOP;
 END $$;
@@ -1524,4 +1529,233 @@ $$;
 CREATE OR REPLACE FUNCTION LoadClientProcessOverrides()
 RETURNS SETOF DelinquencyOverrides LANGUAGE sql AS $$
   SELECT * FROM DelinquencyOverrides WHERE StageID IS NULL AND NOT COALESCE(IsDeleted, false) ORDER BY ClientID, ProcessID;
+$$;
+
+-- ===================================================================== bank integration (lockbox files, bank batches, reports)
+
+-- The lockbox records of a bank batch (LockboxRecord(row)) with the account and owner they matched.
+CREATE OR REPLACE FUNCTION payments_lockbox_rows(p_bankbatchid bigint, p_bankid integer)
+RETURNS TABLE (RecordID integer, BankBatchID integer, ParentID integer, ExternalID bigint, BankPrimaryKey varchar, BankAccountNumber varchar, BankDataSource varchar,
+               BankDataType varchar, BatchID varchar, ClientID integer, ClientName varchar, UnitAccountID integer, UnitAccountNumber varchar, DisplayName varchar,
+               PostingCodeID integer, ARTransactionID integer, PostingDate timestamp, ItemAmount numeric(19,4), RefNumber varchar, Description text, ExtraData text,
+               MatchType integer, Matched boolean, Posted boolean, DoNotProcess boolean, ErrorMessage text, Source integer)
+LANGUAGE sql AS $$
+  SELECT r.RecordID, r.BankBatchID, r.ParentID, r.ExternalID, r.BankPrimaryKey, r.BankAccountNumber, r.BankDataSource, r.BankDataType, r.BatchID,
+         COALESCE(r.ClientID, ua.ClientID), c.ClientName, r.UnitAccountID, ua.AccountNumber, payments_owner_name(r.UnitAccountID), r.PostingCodeID, r.ARTransactionID,
+         r.PostingDate, r.ItemAmount, r.RefNumber, r.Description, r.ExtraData, r.MatchType, COALESCE(r.Matched, false), COALESCE(r.Posted, false),
+         COALESCE(r.DoNotProcess, false), r.ErrorMessage, r.Source
+  FROM LockboxRecords r JOIN BankBatches b ON b.BankBatchID = r.BankBatchID
+  LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = r.UnitAccountID LEFT JOIN Clients c ON c.ClientID = COALESCE(r.ClientID, ua.ClientID)
+  WHERE r.BankBatchID = p_bankbatchid AND (COALESCE(p_bankid, 0) = 0 OR b.BankID = p_bankid)
+  ORDER BY r.RecordID;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadLockboxRecordsByBankBatchID(p_bankbatchid integer, p_bankid integer)
+RETURNS TABLE (RecordID integer, BankBatchID integer, ParentID integer, ExternalID bigint, BankPrimaryKey varchar, BankAccountNumber varchar, BankDataSource varchar,
+               BankDataType varchar, BatchID varchar, ClientID integer, ClientName varchar, UnitAccountID integer, UnitAccountNumber varchar, DisplayName varchar,
+               PostingCodeID integer, ARTransactionID integer, PostingDate timestamp, ItemAmount numeric(19,4), RefNumber varchar, Description text, ExtraData text,
+               MatchType integer, Matched boolean, Posted boolean, DoNotProcess boolean, ErrorMessage text, Source integer)
+LANGUAGE sql AS $$ SELECT * FROM payments_lockbox_rows(p_bankbatchid, p_bankid) $$;
+
+CREATE OR REPLACE FUNCTION ABI_LoadLockboxRecordsByBankBatchID(p_bankbatchid bigint, p_bankid integer)
+RETURNS TABLE (RecordID integer, BankBatchID integer, ParentID integer, ExternalID bigint, BankPrimaryKey varchar, BankAccountNumber varchar, BankDataSource varchar,
+               BankDataType varchar, BatchID varchar, ClientID integer, ClientName varchar, UnitAccountID integer, UnitAccountNumber varchar, DisplayName varchar,
+               PostingCodeID integer, ARTransactionID integer, PostingDate timestamp, ItemAmount numeric(19,4), RefNumber varchar, Description text, ExtraData text,
+               MatchType integer, Matched boolean, Posted boolean, DoNotProcess boolean, ErrorMessage text, Source integer)
+LANGUAGE sql AS $$ SELECT * FROM payments_lockbox_rows(p_bankbatchid, p_bankid) $$;
+
+-- The posted records of a bank batch, by their bank's id (ExternalID) and AR transaction.
+CREATE OR REPLACE FUNCTION ABI_GetLockboxRecordPosted(p_bankbatchid bigint)
+RETURNS TABLE (RecordID integer, ExternalID bigint, ARTransactionID integer, Posted boolean)
+LANGUAGE sql AS $$
+  SELECT r.RecordID, r.ExternalID, r.ARTransactionID, true FROM LockboxRecords r
+  WHERE r.BankBatchID = p_bankbatchid AND COALESCE(r.Posted, false) AND COALESCE(r.ARTransactionID, 0) <> 0;
+$$;
+
+-- The record the bank knows by an id (LockboxRecord(row)), the latest first.
+CREATE OR REPLACE FUNCTION LoadLockboxRecord(p_externalid bigint)
+RETURNS TABLE (RecordID integer, BankBatchID integer, ParentID integer, ExternalID bigint, BankPrimaryKey varchar, BankAccountNumber varchar, BankDataSource varchar,
+               BankDataType varchar, BatchID varchar, ClientID integer, ClientName varchar, UnitAccountID integer, UnitAccountNumber varchar, DisplayName varchar,
+               PostingCodeID integer, ARTransactionID integer, PostingDate timestamp, ItemAmount numeric(19,4), RefNumber varchar, Description text, ExtraData text,
+               MatchType integer, Matched boolean, Posted boolean, DoNotProcess boolean, ErrorMessage text, Source integer)
+LANGUAGE sql AS $$
+  SELECT x.* FROM LockboxRecords r CROSS JOIN LATERAL payments_lockbox_rows(r.BankBatchID, NULL) x
+  WHERE r.ExternalID = p_externalid AND x.RecordID = r.RecordID ORDER BY r.RecordID DESC LIMIT 1;
+$$;
+
+-- Whether a bank's record (by its id) is already posted: the AR transaction it posted as, else 0.
+CREATE OR REPLACE FUNCTION AUTO_ISLockboxRecordPosted(p_externalid bigint)
+RETURNS TABLE (ARTransactionID integer) LANGUAGE sql AS $$
+  SELECT COALESCE((SELECT r.ARTransactionID FROM LockboxRecords r WHERE r.ExternalID = p_externalid AND COALESCE(r.Posted, false)
+                   AND COALESCE(r.ARTransactionID, 0) <> 0 ORDER BY r.RecordID DESC LIMIT 1), 0);
+$$;
+
+-- Whether a bank batch was already fully processed (its records all posted, as many as the bank sent).
+CREATE OR REPLACE FUNCTION AUTO_IsThisBankBatchSuccessful(p_bankbatchid bigint, p_attributedatacount integer)
+RETURNS TABLE (Success boolean) LANGUAGE sql AS $$
+  SELECT COALESCE((SELECT b.Success AND (p_attributedatacount IS NULL OR b.AttributeDataCount >= p_attributedatacount) FROM BankBatches b WHERE b.BankBatchID = p_bankbatchid), false);
+$$;
+CREATE OR REPLACE FUNCTION AUTO_IsThisBankBatchSuccessful(p_bankbatchid text, p_attributedatacount integer)
+RETURNS TABLE (Success boolean) LANGUAGE sql AS $$
+  SELECT s.Success FROM AUTO_IsThisBankBatchSuccessful(CASE WHEN p_bankbatchid ~ '^[0-9]+$' THEN p_bankbatchid::bigint END, p_attributedatacount) s;
+$$;
+
+-- After posting a batch: its transaction count and success flag follow its records.
+CREATE OR REPLACE FUNCTION AUTO_UpdateBBTransactions(p_bankbatchid integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE BankBatches b SET TransactionCount = (SELECT count(*) FROM LockboxRecords r WHERE r.BankBatchID = b.BankBatchID AND COALESCE(r.Posted, false)),
+         Success = NOT EXISTS (SELECT 1 FROM LockboxRecords r WHERE r.BankBatchID = b.BankBatchID AND NOT COALESCE(r.Posted, false) AND NOT COALESCE(r.DoNotProcess, false))
+  WHERE b.BankBatchID = p_bankbatchid;
+$$;
+
+-- A bank batch (BankBatch(row)).
+CREATE OR REPLACE FUNCTION LoadBankBatch(p_bankbatchid integer)
+RETURNS SETOF BankBatches LANGUAGE sql AS $$
+  SELECT * FROM BankBatches WHERE BankBatchID = p_bankbatchid;
+$$;
+
+-- A bank's lockbox batches not yet posted through.
+CREATE OR REPLACE FUNCTION LoadUnprocessedLockboxBankBatchesByBankID(p_bankid integer)
+RETURNS SETOF BankBatches LANGUAGE sql AS $$
+  SELECT * FROM BankBatches WHERE BankID = p_bankid AND NOT LockboxSuccess ORDER BY BatchDate, BankBatchID;
+$$;
+
+-- The dates of a bank's last ten batches from a date.
+CREATE OR REPLACE FUNCTION LastTenBankBatchDatesByBank(p_bankid integer, p_startdate timestamp)
+RETURNS TABLE (BatchDate timestamp) LANGUAGE sql AS $$
+  SELECT b.BatchDate FROM BankBatches b WHERE b.BankID = p_bankid AND b.BatchDate >= COALESCE(p_startdate, '-infinity')
+  ORDER BY b.BatchDate DESC LIMIT 10;
+$$;
+
+-- When a bank's lockbox was last run (its latest batch).
+CREATE OR REPLACE FUNCTION GetLastLockboxRunDateForBank(p_bankid integer)
+RETURNS TABLE (LastRunDate timestamp) LANGUAGE sql AS $$
+  SELECT max(b.BatchDate) FROM BankBatches b WHERE b.BankID = p_bankid;
+$$;
+
+-- The banks with an integration (UseAdvancedIntegration names it).
+CREATE OR REPLACE FUNCTION GetIntegratedBanks()
+RETURNS TABLE (BankID integer, Name varchar, UseAdvancedIntegration integer)
+LANGUAGE sql AS $$
+  SELECT b.BankID, b.Name, b.UseAdvancedIntegration
+  FROM Banks b WHERE COALESCE(b.UseAdvancedIntegration, 0) <> 0 AND NOT COALESCE(b.IsDeleted, false) ORDER BY b.Name;
+$$;
+
+-- The lockbox codes on the accounts of the banks of an integration partner.
+CREATE OR REPLACE FUNCTION LoadLockboxCodesForIntegratedBank(p_integrationpartnerid integer)
+RETURNS TABLE (LockboxCode varchar, ClientID integer, BankID integer)
+LANGUAGE sql AS $$
+  SELECT lc.LockboxCode, lc.ClientID, lc.BankID FROM payments_lockbox_codes() lc JOIN Banks b ON b.BankID = lc.BankID
+  WHERE COALESCE(b.IntegrationPartnerID, 0) = p_integrationpartnerid OR (COALESCE(p_integrationpartnerid, 0) = 0 AND COALESCE(b.UseAdvancedIntegration, 0) <> 0)
+  ORDER BY lc.LockboxCode;
+$$;
+
+-- The banks (ELMENIA ids) a lockbox code's account is at.
+CREATE OR REPLACE FUNCTION ABI_GetELMENIABankIDsFromLockboxCode(p_lockboxcode varchar)
+RETURNS TABLE (BankID integer, ELMENIAMgmtCoID varchar, LockboxCode varchar)
+LANGUAGE sql AS $$
+  SELECT b.BankID, b.ELMENIAMgmtCoID, lc.LockboxCode FROM payments_lockbox_codes() lc JOIN Banks b ON b.BankID = lc.BankID WHERE lc.LockboxCode = p_lockboxcode;
+$$;
+
+-- The homeowner accounts of the client a lockbox code belongs to, with where their payments post.
+CREATE OR REPLACE FUNCTION ABI_GetLockboxExtraDataByAssociation(p_lockboxcode varchar)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, PriorAccountNumber varchar, ClientID integer, ClientName varchar, GroupID integer, PostingCodeID integer,
+               TAcctID integer, DisplayName varchar, LockboxCode varchar)
+LANGUAGE sql AS $$
+  SELECT ua.UnitAccountID, ua.AccountNumber, ua.PriorAccountNumber, ua.ClientID, c.ClientName, ua.GroupID, lc.PostingCodeID, lc.TAcctID,
+         payments_owner_name(ua.UnitAccountID), lc.LockboxCode
+  FROM payments_lockbox_codes() lc JOIN UnitAccounts ua ON ua.ClientID = lc.ClientID AND NOT ua.IsDeleted JOIN Clients c ON c.ClientID = ua.ClientID
+  WHERE lc.LockboxCode = p_lockboxcode ORDER BY ua.AccountNumber;
+$$;
+
+-- The transaction accounts (ABI_LoadTransactionAccounts) with the clients that use them.
+CREATE OR REPLACE FUNCTION ABI_LoadTransactionAccounts()
+RETURNS TABLE (TAcctID integer, TAcctName varchar, SystemTAcctID varchar, ClientID integer, IsDefault boolean)
+LANGUAGE sql AS $$
+  SELECT ta.TAcctID, ta.TAcctName, ta.SystemTAcctID::varchar, l.ClientID, COALESCE(l.IsDefault, false)
+  FROM TransactionAccounts ta LEFT JOIN LinkClientToTransactionAccount l ON l.TAcctID = ta.TAcctID AND NOT COALESCE(l.IsDeleted, false)
+  WHERE NOT COALESCE(ta.IsDeleted, false) ORDER BY l.ClientID, ta.TAcctID;
+$$;
+
+-- A check image of a lockbox batch (and its ticket) noted for the records.
+CREATE OR REPLACE FUNCTION WriteToLockboxDocumentsTable(p_checkid integer, p_ticketcheckid integer, p_batchid varchar)
+RETURNS void LANGUAGE sql AS $$
+  INSERT INTO LockboxDocuments (CheckID, TicketCheckID, BatchID) VALUES (p_checkid, NULLIF(p_ticketcheckid, 0), p_batchid);
+$$;
+
+-- Lockbox reports (frmLockboxReports, AutomatedBankingIntegration): a bank's reports between two dates.
+CREATE OR REPLACE FUNCTION LoadLockboxReports(p_bankid integer, p_from timestamp, p_to timestamp)
+RETURNS TABLE (ReportID integer, LockboxFileID integer, BankID integer, BankBatchID integer, BankDataSource varchar, PostingDate timestamp, TransCount integer, DateCreated timestamp)
+LANGUAGE sql AS $$
+  SELECT r.ReportID, r.LockboxFileID, r.BankID, l.BBID, r.BankDataSource, COALESCE(b.BatchDate, r.DateCreated), r.TransCount, r.DateCreated
+  FROM LockboxReports r LEFT JOIN LinkBankBatchToLockboxFile l ON l.LBFileID = r.LockboxFileID LEFT JOIN BankBatches b ON b.BankBatchID = l.BBID
+  WHERE NOT r.IsDeleted AND (COALESCE(p_bankid, 0) = 0 OR r.BankID = p_bankid) AND COALESCE(b.BatchDate, r.DateCreated) BETWEEN p_from AND p_to
+  ORDER BY 6 DESC, r.ReportID;
+$$;
+
+-- The reports of a bank batch with how many of its records each covers (the caller also reads a
+-- second set, the batch's lockbox records, which the stand-in's one result set cannot carry).
+CREATE OR REPLACE FUNCTION DAT_GetBBIDsForLockboxReports(p_bankbatchid integer)
+RETURNS TABLE (ReportID integer, BankBatchID integer, BankID integer, BankDataSource varchar, DateCreated timestamp, PostedLRCount integer)
+LANGUAGE sql AS $$
+  SELECT r.ReportID, l.BBID, r.BankID, r.BankDataSource, r.DateCreated,
+         (SELECT count(*) FROM LockboxRecords x WHERE x.BankBatchID = l.BBID AND COALESCE(x.Posted, false) AND COALESCE(x.BankDataSource, '') = COALESCE(r.BankDataSource, ''))::integer
+  FROM LinkBankBatchToLockboxFile l JOIN LockboxReports r ON r.LockboxFileID = l.LBFileID AND NOT r.IsDeleted
+  WHERE l.BBID = p_bankbatchid ORDER BY r.ReportID;
+$$;
+
+-- A bank batch's posted records by data source, for its report (first of the two sets the caller reads).
+CREATE OR REPLACE FUNCTION DAT_LoadBBDataForReport(p_bankbatchid integer)
+RETURNS TABLE (BankDataSource varchar, RecordCount integer, Total numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT r.BankDataSource, count(*)::integer, sum(r.ItemAmount) FROM LockboxRecords r
+  WHERE r.BankBatchID = p_bankbatchid AND COALESCE(r.Posted, false) GROUP BY r.BankDataSource ORDER BY r.BankDataSource;
+$$;
+
+-- A bank batch's posted record count against its reports' counts.
+CREATE OR REPLACE FUNCTION DAT_ValidateBBLockboxReports(p_bankbatchid integer)
+RETURNS TABLE (PostedCount integer, ReportedCount integer)
+LANGUAGE sql AS $$
+  SELECT (SELECT count(*) FROM LockboxRecords x WHERE x.BankBatchID = p_bankbatchid AND COALESCE(x.Posted, false))::integer,
+         (SELECT COALESCE(sum(r.TransCount), 0) FROM LinkBankBatchToLockboxFile l JOIN LockboxReports r ON r.LockboxFileID = l.LBFileID AND NOT r.IsDeleted WHERE l.BBID = p_bankbatchid)::integer;
+$$;
+
+-- 070 AutoReconciliation: whether a bank transaction is already an auto-reconciliation item of a client's account.
+CREATE OR REPLACE FUNCTION AutoRecItemExists(p_clientid integer, p_accountid integer, p_transactionid integer)
+RETURNS TABLE (ItemExists boolean) LANGUAGE sql AS $$
+  SELECT EXISTS (SELECT 1 FROM AutoRecItems a WHERE a.ClientID = p_clientid AND a.AccountID = p_accountid AND a.RefNumber = p_transactionid::varchar AND NOT COALESCE(a.IsDeleted, false));
+$$;
+
+-- Western Alliance (ELMENIA): the bank accounts to fetch, the nightly transactions saved, read and committed.
+CREATE OR REPLACE FUNCTION ELMENIA_GetTPAccounts(p_bankid integer)
+RETURNS TABLE (AccountID integer, ClientID integer, BankAccountNumber varchar)
+LANGUAGE sql AS $$
+  SELECT a.AccountID, a.ClientID, a.BankAccountNumber FROM Accounts a
+  WHERE a.BankID = p_bankid AND COALESCE(a.BankAccountNumber, '') ~ '^[0-9]+$' AND NOT COALESCE(a.IsDeleted, false) ORDER BY a.AccountID;
+$$;
+
+CREATE OR REPLACE FUNCTION ELMENIA_SaveNightlyTransaction(p_accountnumber text, p_checknumber integer, p_description text, p_externaltransactioncode text,
+  p_institutionnumber text, p_ischecktransaction boolean, p_posteddate timestamp, p_tracenumber text, p_transactionamount numeric, p_transactioncodedescription text,
+  p_transactioncodetype text, p_transactiondate timestamp, p_transactionid integer)
+RETURNS TABLE (NewID integer) LANGUAGE sql AS $$
+  INSERT INTO ELMENIANightlyTransactions (AccountNumber, CheckNumber, Description, ExternalTransactionCode, InstitutionNumber, IsCheckTransaction, PostedDate, TraceNumber,
+                                          TransactionAmount, TransactionCodeDescription, TransactionCodeType, TransactionDate, TransactionID)
+  VALUES (p_accountnumber, p_checknumber, p_description, p_externaltransactioncode, p_institutionnumber, COALESCE(p_ischecktransaction, false), p_posteddate, p_tracenumber,
+          p_transactionamount, p_transactioncodedescription, p_transactioncodetype, p_transactiondate, p_transactionid)
+  RETURNING ID;
+$$;
+
+CREATE OR REPLACE FUNCTION ELMENIA_GetTPItems(p_bankaccountnumber text)
+RETURNS TABLE (ID integer, AccountNumber varchar, AccountID integer, ClientID integer, CheckNumber integer, Description text, IsCheckTransaction boolean, PostedDate timestamp,
+               TransactionAmount numeric(19,4), TransactionCodeType varchar, TransactionDate timestamp, TransactionID integer)
+LANGUAGE sql AS $$
+  SELECT n.ID, n.AccountNumber, a.AccountID, a.ClientID, n.CheckNumber, n.Description, n.IsCheckTransaction, n.PostedDate, n.TransactionAmount, n.TransactionCodeType,
+         n.TransactionDate, n.TransactionID
+  FROM ELMENIANightlyTransactions n LEFT JOIN Accounts a ON a.BankAccountNumber = n.AccountNumber
+  WHERE n.AccountNumber = p_bankaccountnumber AND NOT n.Committed ORDER BY n.TransactionDate, n.ID;
+$$;
+
+CREATE OR REPLACE FUNCTION ELMENIA_CommitItems(p_bankaccountnumber text)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE ELMENIANightlyTransactions SET Committed = true WHERE AccountNumber = p_bankaccountnumber;
 $$;

@@ -397,3 +397,32 @@ CREATE TABLE IF NOT EXISTS AppliedInterest (
   CreatedBy integer,
   DateCreated timestamp DEFAULT LOCALTIMESTAMP
 );
+
+-- A bank's nightly account transactions (Western Alliance; ELMENIA_SaveNightlyTransaction) and
+-- the lockbox check images named for the records (WriteToLockboxDocumentsTable).
+CREATE TABLE IF NOT EXISTS ELMENIANightlyTransactions (
+  ID serial PRIMARY KEY,
+  AccountNumber varchar(50),
+  CheckNumber integer,
+  Description text,
+  ExternalTransactionCode varchar(50),
+  InstitutionNumber varchar(50),
+  IsCheckTransaction boolean NOT NULL DEFAULT false,
+  PostedDate timestamp,
+  TraceNumber varchar(50),
+  TransactionAmount numeric(19,4),
+  TransactionCodeDescription text,
+  TransactionCodeType varchar(50),
+  TransactionDate timestamp,
+  TransactionID integer,
+  Committed boolean NOT NULL DEFAULT false,
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP
+);
+
+CREATE TABLE IF NOT EXISTS LockboxDocuments (
+  ID serial PRIMARY KEY,
+  CheckID integer,
+  TicketCheckID integer,
+  BatchID varchar(50),
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP
+);

@@ -93,7 +93,7 @@ ALTER TABLE TransactionAccounts ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAU
 ALTER TABLE Banks ADD COLUMN IF NOT EXISTS MgmtCoID varchar(50);
 ALTER TABLE Banks ADD COLUMN IF NOT EXISTS LockboxType integer DEFAULT 0;
 ALTER TABLE Banks ADD COLUMN IF NOT EXISTS IntegrationPartnerID integer DEFAULT 0;
-ALTER TABLE Banks ADD COLUMN IF NOT EXISTS UseAdvancedIntegration boolean DEFAULT false;
+ALTER TABLE Banks ADD COLUMN IF NOT EXISTS UseAdvancedIntegration integer DEFAULT 0;
 ALTER TABLE Banks ADD COLUMN IF NOT EXISTS PPOutputType integer DEFAULT 0;
 ALTER TABLE Banks ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT false;
 
@@ -286,3 +286,41 @@ ALTER TABLE NonStandardACHSettings ADD COLUMN IF NOT EXISTS BankID integer;
 ALTER TABLE NonStandardACHSettings ADD COLUMN IF NOT EXISTS RecordType integer;
 ALTER TABLE NonStandardACHSettings ADD COLUMN IF NOT EXISTS SettingTypeID integer;
 ALTER TABLE NonStandardACHSettings ADD COLUMN IF NOT EXISTS OverrideValue varchar(100);
+
+-- Lockbox records of the bank batches (Common_Objects.LockboxRecord), and the copy taken before a
+-- batch is posted again (LockboxRecordsBak, this group's: INSERT ... SELECT * FROM LockboxRecords).
+CREATE TABLE IF NOT EXISTS LockboxRecords (RecordID serial PRIMARY KEY);
+ALTER TABLE LockboxRecords ADD COLUMN IF NOT EXISTS BankBatchID integer;
+ALTER TABLE LockboxRecords ADD COLUMN IF NOT EXISTS ParentID integer;
+ALTER TABLE LockboxRecords ADD COLUMN IF NOT EXISTS ExternalID bigint;
+ALTER TABLE LockboxRecords ADD COLUMN IF NOT EXISTS BankPrimaryKey varchar(100);
+ALTER TABLE LockboxRecords ADD COLUMN IF NOT EXISTS BankAccountNumber varchar(50);
+ALTER TABLE LockboxRecords ADD COLUMN IF NOT EXISTS BankDataSource varchar(100);
+ALTER TABLE LockboxRecords ADD COLUMN IF NOT EXISTS BankDataType varchar(50);
+ALTER TABLE LockboxRecords ADD COLUMN IF NOT EXISTS BatchID varchar(50);
+ALTER TABLE LockboxRecords ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE LockboxRecords ADD COLUMN IF NOT EXISTS UnitAccountID integer;
+ALTER TABLE LockboxRecords ADD COLUMN IF NOT EXISTS PostingCodeID integer;
+ALTER TABLE LockboxRecords ADD COLUMN IF NOT EXISTS ARTransactionID integer;
+ALTER TABLE LockboxRecords ADD COLUMN IF NOT EXISTS PostingDate timestamp;
+ALTER TABLE LockboxRecords ADD COLUMN IF NOT EXISTS ItemAmount numeric(19,4);
+ALTER TABLE LockboxRecords ADD COLUMN IF NOT EXISTS RefNumber varchar(50);
+ALTER TABLE LockboxRecords ADD COLUMN IF NOT EXISTS Description text;
+ALTER TABLE LockboxRecords ADD COLUMN IF NOT EXISTS ExtraData text;
+ALTER TABLE LockboxRecords ADD COLUMN IF NOT EXISTS MatchType integer;
+ALTER TABLE LockboxRecords ADD COLUMN IF NOT EXISTS Matched boolean DEFAULT false;
+ALTER TABLE LockboxRecords ADD COLUMN IF NOT EXISTS Posted boolean DEFAULT false;
+ALTER TABLE LockboxRecords ADD COLUMN IF NOT EXISTS DoNotProcess boolean DEFAULT false;
+ALTER TABLE LockboxRecords ADD COLUMN IF NOT EXISTS ErrorMessage text;
+ALTER TABLE LockboxRecords ADD COLUMN IF NOT EXISTS Source integer;
+CREATE TABLE IF NOT EXISTS LockboxRecordsBak (LIKE LockboxRecords);
+ALTER TABLE LockboxRecordsBak ALTER COLUMN RecordID DROP NOT NULL;
+
+ALTER TABLE Banks ADD COLUMN IF NOT EXISTS ELMENIAMgmtCoID varchar(50);
+ALTER TABLE Banks ADD COLUMN IF NOT EXISTS ELMENIAMgmtCoAuthKey varchar(100);
+
+CREATE TABLE IF NOT EXISTS AutoRecItems (ID serial PRIMARY KEY);
+ALTER TABLE AutoRecItems ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE AutoRecItems ADD COLUMN IF NOT EXISTS AccountID integer;
+ALTER TABLE AutoRecItems ADD COLUMN IF NOT EXISTS RefNumber varchar(50);
+ALTER TABLE AutoRecItems ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT false;
