@@ -13,34 +13,39 @@ BEGIN
            WHERE n.nspname = current_schema() AND p.proname = ANY (ARRAY[
              'abi_getelmeniabankidsfromlockboxcode', 'abi_getlockboxextradatabyassociation', 'abi_getlockboxrecordposted', 'abi_loadlockboxrecordsbybankbatchid', 'abi_loadtransactionaccounts', 'auto_islockboxrecordposted',
              'auto_isthisbankbatchsuccessful', 'auto_updatebbtransactions', 'autorecitemexists', 'checkachbatchpost', 'checkallowdepositreopen', 'cleanupsinglestepdelinquencies',
-             'clearachbatch', 'clearpositivepayfile', 'commitachbatch', 'createnewdepositregister', 'createpospayfile', 'dat_getbbidsforlockboxreports',
+             'clearachbatch', 'clearpositivepayfile', 'commitachbatch', 'cpg_getlockboxcodeforclientid', 'cpg_getownersfromclientid', 'cpg_getpendingtransactions',
+             'cpg_getunpostedtransactions', 'cpg_postgatewaytransaction', 'cpg_updatetransaction', 'createnewdepositregister', 'createpospayfile', 'dat_getbbidsforlockboxreports',
              'dat_loadbbdataforreport', 'dat_validatebblockboxreports', 'deleteachdefinition', 'deletedefaultimportdefinitions', 'deleteinterestrunprocess', 'diag_fixoverapplicationsbyclient',
              'elmenia_commititems', 'elmenia_gettpaccounts', 'elmenia_gettpitems', 'elmenia_savenightlytransaction', 'getachopenbalancesbyclient', 'getachopenbalancesforprocessbyartransactionids',
              'getallclientdelinquencystatuses', 'getalldelinquencyletterrecipients', 'getaraccountingbasisforclient', 'getbankdetailsfromlockboxcode', 'getbatchreport', 'getclientimportdetail',
-             'getcorrectpostingdateforcharge', 'getcountnotificationprocesses', 'getcurrentmostadvanceddelstageid', 'getdataforrentalownertransactions', 'getdefaultimportdefinitions', 'getdeleteddeposititems',
-             'getdelinquencyitemcharges', 'getintegratedbanks', 'getisvalidlockboxbank', 'getlastlockboxrundateforbank', 'getlatefeeexceptionsbyclient', 'getlinkedpostingcodesbyip',
-             'getlinkedpostingcodesbylfp', 'getmanualreasonid', 'getnextbatchid', 'getnextsplitlinkid', 'getonetimeachclientsperbank', 'getopendepositid2',
-             'getpositivepayfilecolumnsbyoutputtype', 'getpositivepayfileconfigbyoutputtype', 'getpositivepayfileconfigcolumnvaluereplacements', 'getunitaccountitemstoaddtodeposit', 'getvalidationbillingrecords', 'getvalidationfrequency',
-             'getvalidationpostingcodes', 'getvalidationpostingcodesbybank', 'lasttenbankbatchdatesbybank', 'loadachbatchitems', 'loadachdefinitions', 'loadallclientdelinquencyoverrides',
-             'loadallclientdelinquencyprocessess', 'loadalldelinquencystagefeeoverrides', 'loadalldelinquencystages', 'loadappliedpaymentsforopencharges', 'loadapplypaymentspostingcodes', 'loadartransactionsforexistingdelinquency',
-             'loadbankbatch', 'loadclientachdefinitions', 'loadclientachtransactionaccounts', 'loadclientcollectionpolicy', 'loadclientdelinquencyprocessess', 'loadclientdelinquencysettings',
-             'loadclientprocessoverrides', 'loadclientvalidationtransactionaccounts', 'loaddelinquencies', 'loaddelinquenciesunitaccount', 'loaddelinquency', 'loaddelinquencyactions',
-             'loaddelinquencyclientfeetypesettings', 'loaddelinquencyclients', 'loaddelinquencyclientsettings', 'loaddelinquencyfeetypes', 'loaddelinquencyopenprocessesbyclient', 'loaddelinquencypastpostings',
-             'loaddelinquencyprintbatches', 'loaddelinquencyprintbatchitems', 'loaddelinquencyprocessestoclosebyclient', 'loaddelinquencystage', 'loaddelinquencystagefeeoverrides', 'loaddelinquencystagemanualstatus',
-             'loaddelinquencysummarychargesmultiple', 'loaddelinquencysummarydocuments', 'loaddelinquencysummarynotes', 'loaddelinquencyvendors', 'loaddepositentrybatch', 'loaddeposits',
-             'loaddepositslipinfo', 'loaddepositslipsettings', 'loadgrouplockboxcodes', 'loadinterestprocess', 'loadinterestprocesses', 'loadlastpaymentdatabyclientbytacct',
-             'loadlatefeeexceptions', 'loadlinkedruninterestprocesses', 'loadlockboxcodesforintegratedbank', 'loadlockboxrecord', 'loadlockboxrecordsbybankbatchid', 'loadlockboxreports',
-             'loadlockboxverificationdatabyclient', 'loadlockboxverificationdatabyclient_priorownerswithbalanceonly', 'loadmanualreasons', 'loadnonstandardachsettings', 'loadopenbalancesbyclienttodate', 'loadopenchargesbyclientwithappliedinteresttodate',
+             'getcorrectpostingdateforcharge', 'getcountnotificationprocesses', 'getcouponqueueobjects', 'getcurrentmostadvanceddelstageid', 'getdataforrentalownertransactions', 'getdefaultimportdefinitions',
+             'getdeleteddeposititems', 'getdelinquencyitemcharges', 'getintegratedbanks', 'getisvalidlockboxbank', 'getlastlockboxrundateforbank', 'getlatefeeexceptionsbyclient',
+             'getlinkedpostingcodesbyip', 'getlinkedpostingcodesbylfp', 'getmanualreasonid', 'getnextbatchid', 'getnextsplitlinkid', 'getonetimeachclientsperbank',
+             'getopendepositid2', 'getpositivepayfilecolumnsbyoutputtype', 'getpositivepayfileconfigbyoutputtype', 'getpositivepayfileconfigcolumnvaluereplacements', 'getstatementdetailsbytacct', 'gettotalbrsfunitcount',
+             'gettotalbrunitcount', 'getunitaccountitemstoaddtodeposit', 'getvalidationbillingrecords', 'getvalidationfrequency', 'getvalidationpostingcodes', 'getvalidationpostingcodesbybank',
+             'isunitaccountonhold', 'lasttenbankbatchdatesbybank', 'loadachbatchitems', 'loadachdefinitions', 'loadallaccountsplusincome', 'loadallclientdelinquencyoverrides',
+             'loadallclientdelinquencyprocessess', 'loadallclienttransactionaccounts', 'loadalldelinquencystagefeeoverrides', 'loadalldelinquencystages', 'loadalldocuments', 'loadallownernamepossibilities',
+             'loadallstatements', 'loadallunitaccountcontactsfromclientid', 'loadallunitaccountsfromclientid', 'loadappliedpaymentsforopencharges', 'loadapplypaymentspostingcodes', 'loadartransactionsforexistingdelinquency',
+             'loadbankbatch', 'loadclientachdefinitions', 'loadclientachtransactionaccounts', 'loadclientcollectionpolicy', 'loadclientcoupondata', 'loadclientcoupontotal',
+             'loadclientdelinquencyprocessess', 'loadclientdelinquencysettings', 'loadclientprocessoverrides', 'loadclientqueuecoupondata', 'loadclientsshort', 'loadclientvalidationtransactionaccounts',
+             'loaddelinquencies', 'loaddelinquenciesunitaccount', 'loaddelinquency', 'loaddelinquencyactions', 'loaddelinquencyclientfeetypesettings', 'loaddelinquencyclients',
+             'loaddelinquencyclientsettings', 'loaddelinquencyfeetypes', 'loaddelinquencyopenprocessesbyclient', 'loaddelinquencypastpostings', 'loaddelinquencyprintbatches', 'loaddelinquencyprintbatchitems',
+             'loaddelinquencyprocessestoclosebyclient', 'loaddelinquencystage', 'loaddelinquencystagefeeoverrides', 'loaddelinquencystagemanualstatus', 'loaddelinquencysummarychargesmultiple', 'loaddelinquencysummarydocuments',
+             'loaddelinquencysummarynotes', 'loaddelinquencyvendors', 'loaddepositentrybatch', 'loaddeposits', 'loaddepositslipinfo', 'loaddepositslipsettings',
+             'loadgltransactiondetail', 'loadgrouplockboxcodes', 'loadinterestprocess', 'loadinterestprocesses', 'loadlastpaymentdatabyclientbytacct', 'loadlatefeeexceptions',
+             'loadlinkedruninterestprocesses', 'loadlockboxcodesforintegratedbank', 'loadlockboxrecord', 'loadlockboxrecordsbybankbatchid', 'loadlockboxreports', 'loadlockboxverificationdatabyclient',
+             'loadlockboxverificationdatabyclient_priorownerswithbalanceonly', 'loadmanualreasons', 'loadnewownercoupondata', 'loadnonstandardachsettings', 'loadopenbalancesbyclienttodate', 'loadopenchargesbyclientwithappliedinteresttodate',
              'loadopenchargesbyunitaccount', 'loadopendelinquencychargesbyclientandpc', 'loadopendelinquencychargesbyclientshort', 'loadopendelinquencychargesbyunitaccount', 'loadopendepositsformultiple', 'loadpaymentsforpositivepayoutput',
              'loadpendingachbatches', 'loadpendingachpaymentbatches', 'loadpostinginfobyacctnumandlockboxcode', 'loadprimarypaymentpostingcodeforclient', 'loadrentalgrouprentpostingcodes', 'loadrentalgrouprentpostingcodesbyclient',
-             'loadunappliedpayments', 'loadunitaccountautoapplydebits', 'loadunitaccountautoapplydebitsbyclient', 'loadunitaccountautoapplydebitsbyunitaccount', 'loadunitaccountpayments', 'loadunitaccountpaymentsbyclient',
-             'loadunitaccountpaymentsbyclientbyartid', 'loadunprocessedlockboxbankbatchesbybankid', 'migratedeposititem', 'payments_ach_batches', 'payments_delinquency_rows', 'payments_deposit_rows',
-             'payments_lockbox_codes', 'payments_lockbox_rows', 'payments_open_charges', 'payments_open_debits', 'payments_open_deposits', 'payments_open_items',
-             'payments_open_payments', 'payments_owner_name', 'payments_unitaccount_by_number', 'payments_validation_rows', 'postappliedinterestentry', 'reloaddelinquency',
-             'reloaddelinquencysummary', 'reopendeposititem', 'report_securitydeposits', 'reports_depositlisting', 'saveclientcollectionpolicy', 'savedefaultimportdefinition',
+             'loadshallowclients', 'loadunappliedpayments', 'loadunitaccountautoapplydebits', 'loadunitaccountautoapplydebitsbyclient', 'loadunitaccountautoapplydebitsbyunitaccount', 'loadunitaccountpayments',
+             'loadunitaccountpaymentsbyclient', 'loadunitaccountpaymentsbyclientbyartid', 'loadunittransactionaccountdetailsfromgl', 'loadunprocessedlockboxbankbatchesbybankid', 'migratedeposititem', 'mp_getpayments',
+             'mp_updatepayment', 'payments_ach_batches', 'payments_coupon_rows', 'payments_delinquency_rows', 'payments_deposit_rows', 'payments_lockbox_codes',
+             'payments_lockbox_rows', 'payments_open_charges', 'payments_open_debits', 'payments_open_deposits', 'payments_open_items', 'payments_open_payments',
+             'payments_owner_name', 'payments_unitaccount_by_number', 'payments_validation_rows', 'postappliedinterestentry', 'reloaddelinquency', 'reloaddelinquencysummary',
+             'reopendeposititem', 'report_securitydeposits', 'reports_depositlisting', 'rollbackgltransactions', 'saveclientcollectionpolicy', 'savedefaultimportdefinition',
              'savedelinquency', 'savedelinquencyprintbatch', 'savedelinquencyprintbatchitem', 'saveinterestprocess', 'saveinterestrunprocess', 'savelatefeeprocess',
-             'savemanualprocessreason', 'savepospayitem', 'sched_quavenopositivepay', 'setdelinquencywebaccessbyunitaccount', 'setquavenopospay', 'superadvancedelinquency',
-             'unitaccountachcount', 'updatestagedisplayorder', 'writetolockboxdocumentstable']) LOOP
+             'savemanualprocessreason', 'savepospayitem', 'savequeuedcoupon', 'sched_quavenopositivepay', 'setdelinquencywebaccessbyunitaccount', 'setquavenopospay',
+             'superadvancedelinquency', 'unitaccountachcount', 'updatestagedisplayorder', 'writecustomfielddata', 'writetolockboxdocumentstable']) LOOP
     EXECUTE 'DROP FUNCTION ' || f || ' CASCADE';
   END LOOP;
 END $$;
@@ -1759,3 +1764,290 @@ CREATE OR REPLACE FUNCTION ELMENIA_CommitItems(p_bankaccountnumber text)
 RETURNS void LANGUAGE sql AS $$
   UPDATE ELMENIANightlyTransactions SET Committed = true WHERE AccountNumber = p_bankaccountnumber;
 $$;
+
+-- ===================================================================== coupons, payment gateway, other loads
+
+-- 070 QueuedCoupon.Save: a coupon queued for output (0 inserts); output NewID.
+CREATE OR REPLACE FUNCTION SaveQueuedCoupon(p_id integer, p_clientid integer, p_unitaccountid integer, p_frequency integer, p_amount numeric, p_output boolean,
+  p_coupondate timestamp, p_startdate timestamp, p_enddate timestamp, p_tacctid integer, p_isdeleted boolean, p_userid integer)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE id integer := p_id;
+BEGIN
+  IF COALESCE(id, 0) = 0 THEN
+    INSERT INTO CouponQueue (ClientID, UnitAccountID, Frequency, Amount, Output, CouponDate, StartDate, EndDate, TAcctID, IsDeleted, CreatedBy)
+    VALUES (p_clientid, p_unitaccountid, p_frequency, p_amount, COALESCE(p_output, false), p_coupondate, p_startdate, p_enddate, p_tacctid, COALESCE(p_isdeleted, false), p_userid)
+    RETURNING CouponQueue.ID INTO id;
+  ELSE
+    UPDATE CouponQueue SET ClientID = p_clientid, UnitAccountID = p_unitaccountid, Frequency = p_frequency, Amount = p_amount, Output = COALESCE(p_output, false),
+           CouponDate = p_coupondate, StartDate = p_startdate, EndDate = p_enddate, TAcctID = p_tacctid, IsDeleted = COALESCE(p_isdeleted, false),
+           LastModified = LOCALTIMESTAMP, ModifiedBy = p_userid
+    WHERE CouponQueue.ID = id;
+  END IF;
+  RETURN QUERY SELECT id;
+END $$;
+
+-- 070 OutputQueuedCoupons: the coupons queued and not yet output.
+CREATE OR REPLACE FUNCTION GetCouponQueueObjects()
+RETURNS TABLE (CouponQueueID integer, ClientID integer, UnitAccountID integer, Frequency integer, Amount numeric(19,4), CouponDate timestamp, StartDate timestamp,
+               EndDate timestamp, TAcctID integer)
+LANGUAGE sql AS $$
+  SELECT q.ID, q.ClientID, q.UnitAccountID, q.Frequency, q.Amount, q.CouponDate, q.StartDate, q.EndDate, q.TAcctID FROM CouponQueue q
+  WHERE NOT q.Output AND NOT q.IsDeleted ORDER BY q.ClientID, q.UnitAccountID;
+$$;
+
+-- 070 ClientCouponOutput: a client's homeowner accounts with their lockbox code (the client's
+-- coupon data; the caller's table input of billing records is not needed to find them).
+CREATE OR REPLACE FUNCTION payments_coupon_rows(p_clientid integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, UnitAccountID integer, AccountNumber varchar, DisplayName varchar, Address1 varchar, City varchar, State varchar,
+               ZipCode varchar, LockboxCode varchar, TAcctID integer, BillingRecordID integer, BRFrequency integer, BRAmount numeric(19,4), BRStartDate timestamp,
+               BREndDate timestamp, IncludeQRCodeStatements boolean)
+LANGUAGE sql AS $$
+  SELECT ua.ClientID, c.ClientName, ua.UnitAccountID, ua.AccountNumber, payments_owner_name(ua.UnitAccountID), u.Address1, u.City, u.State, u.ZipCode,
+         lc.LockboxCode, COALESCE(b.TAcctID, lc.TAcctID), b.BillingRecordID, b.Frequency, b.Amount, b.StartDate, b.EndDate, false
+  FROM UnitAccounts ua JOIN Clients c ON c.ClientID = ua.ClientID LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  LEFT JOIN LATERAL (SELECT x.* FROM payments_lockbox_codes() x WHERE x.ClientID = ua.ClientID ORDER BY x.PostingCodeID LIMIT 1) lc ON true
+  LEFT JOIN BillingRecords b ON b.UnitAccountID = ua.UnitAccountID AND NOT COALESCE(b.IsDeleted, false)
+  WHERE ua.ClientID = p_clientid AND NOT ua.IsDeleted ORDER BY ua.AccountNumber;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadClientCouponData(p_clientid integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, UnitAccountID integer, AccountNumber varchar, DisplayName varchar, Address1 varchar, City varchar, State varchar,
+               ZipCode varchar, LockboxCode varchar, TAcctID integer, BillingRecordID integer, BRFrequency integer, BRAmount numeric(19,4), BRStartDate timestamp,
+               BREndDate timestamp, IncludeQRCodeStatements boolean)
+LANGUAGE sql AS $$ SELECT * FROM payments_coupon_rows(p_clientid) $$;
+
+-- The coupons queued for a client's homeowner accounts (CouponQueueID marks them output after).
+CREATE OR REPLACE FUNCTION LoadClientQueueCouponData(p_clientid integer)
+RETURNS TABLE (CouponQueueID integer, ClientID integer, ClientName varchar, UnitAccountID integer, AccountNumber varchar, DisplayName varchar, Address1 varchar, City varchar,
+               State varchar, ZipCode varchar, LockboxCode varchar, TAcctID integer, BillingRecordID integer, BRFrequency integer, BRAmount numeric(19,4), BRStartDate timestamp,
+               BREndDate timestamp, IncludeQRCodeStatements boolean)
+LANGUAGE sql AS $$
+  SELECT q.ID, r.ClientID, r.ClientName, r.UnitAccountID, r.AccountNumber, r.DisplayName, r.Address1, r.City, r.State, r.ZipCode, r.LockboxCode, COALESCE(q.TAcctID, r.TAcctID),
+         r.BillingRecordID, q.Frequency, q.Amount, q.StartDate, q.EndDate, r.IncludeQRCodeStatements
+  FROM CouponQueue q JOIN LATERAL (SELECT DISTINCT ON (x.UnitAccountID) x.* FROM payments_coupon_rows(p_clientid) x WHERE x.UnitAccountID = q.UnitAccountID) r ON true
+  WHERE q.ClientID = p_clientid AND NOT q.Output AND NOT q.IsDeleted AND r.LockboxCode IS NOT NULL
+  ORDER BY r.AccountNumber;
+$$;
+
+-- How many homeowner accounts of a client a billing record (or all its billing records) bills.
+CREATE OR REPLACE FUNCTION LoadClientCouponTotal(p_clientid integer, p_billingrecordid integer)
+RETURNS TABLE (CouponTotal integer) LANGUAGE sql AS $$
+  SELECT count(DISTINCT b.UnitAccountID)::integer FROM BillingRecords b JOIN UnitAccounts ua ON ua.UnitAccountID = b.UnitAccountID
+  WHERE ua.ClientID = p_clientid AND NOT COALESCE(b.IsDeleted, false) AND (p_billingrecordid IS NULL OR b.BillingRecordID = p_billingrecordid);
+$$;
+
+-- 070 CouponPrinting: a new owner's billing records on a transaction account.
+CREATE OR REPLACE FUNCTION LoadNewOwnerCouponData(p_unitaccountid integer, p_tacctid integer)
+RETURNS TABLE (BillingRecordID integer, UnitAccountID integer, PostingCodeID integer, TAcctID integer, Amount numeric(19,4), Frequency integer, StartDate timestamp,
+               EndDate timestamp, CalcType integer, Rounding integer, BillableSQFT integer, BillingValue numeric(19,4), PercentValue numeric(19,4), PostingDay integer)
+LANGUAGE sql AS $$
+  SELECT b.BillingRecordID, b.UnitAccountID, b.PostingCodeID, b.TAcctID, b.Amount, b.Frequency, b.StartDate, b.EndDate, b.CalcType, 0, 0, 1::numeric, 100::numeric, 1
+  FROM BillingRecords b WHERE b.UnitAccountID = p_unitaccountid AND (COALESCE(p_tacctid, 0) = 0 OR b.TAcctID = p_tacctid) AND NOT COALESCE(b.IsDeleted, false)
+  ORDER BY b.StartDate, b.BillingRecordID;
+$$;
+
+-- 070 CouponPrinting / 089 LeaseProfile: how many units a billing record's client has (and how
+-- many of them are billed by square feet: the same count where no areas are kept).
+CREATE OR REPLACE FUNCTION GetTotalBRUnitCount(p_billingrecordid integer)
+RETURNS TABLE (UnitCount integer) LANGUAGE sql AS $$
+  SELECT count(*)::integer FROM UnitAccounts ua
+  WHERE NOT ua.IsDeleted AND ua.ClientID = (SELECT x.ClientID FROM BillingRecords b JOIN UnitAccounts x ON x.UnitAccountID = b.UnitAccountID WHERE b.BillingRecordID = p_billingrecordid);
+$$;
+
+CREATE OR REPLACE FUNCTION GetTotalBRSFUnitCount(p_billingrecordid integer)
+RETURNS TABLE (UnitCount integer) LANGUAGE sql AS $$ SELECT * FROM GetTotalBRUnitCount(p_billingrecordid) $$;
+
+-- Payment gateway (CaliberGatewayPayLease): a client's lockbox codes, its owners as residents,
+-- the gateway's payments recorded, those to post and those whose status may still change.
+CREATE OR REPLACE FUNCTION CPG_GetLockboxCodeForClientID(p_clientid integer)
+RETURNS TABLE (LockBoxCode varchar) LANGUAGE sql AS $$
+  SELECT lc.LockboxCode FROM payments_lockbox_codes() lc WHERE lc.ClientID = p_clientid ORDER BY lc.LockboxCode;
+$$;
+
+CREATE OR REPLACE FUNCTION CPG_GetOwnersFromClientID(p_clientid integer)
+RETURNS TABLE (ResidentID varchar, SecondaryResidentID varchar, UnitID integer, UnitAccountID integer, ContactID integer, NameOption integer, FirstName varchar, LastName varchar,
+               Name varchar, StreetAddress varchar, City varchar, State varchar, ZipCode varchar, Phone varchar, LockboxCode varchar, Hold boolean, ClientID integer)
+LANGUAGE sql AS $$
+  SELECT (ua.UnitID || '|' || c.ContactID || '|0')::varchar, ua.AccountNumber, ua.UnitID, ua.UnitAccountID, c.ContactID, 0, c.FirstName, c.LastName,
+         (COALESCE(c.FirstName || ' ', '') || COALESCE(c.LastName, ''))::varchar, u.Address1, u.City, u.State, u.ZipCode, NULL::varchar,
+         (SELECT lc.LockboxCode FROM payments_lockbox_codes() lc WHERE lc.ClientID = ua.ClientID ORDER BY lc.PostingCodeID LIMIT 1), COALESCE(ua.OnHold, false), ua.ClientID
+  FROM UnitAccounts ua JOIN LinkContactToUnitAccount l ON l.UnitAccountID = ua.UnitAccountID JOIN Contacts c ON c.ContactID = l.ContactID LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  WHERE ua.ClientID = p_clientid AND NOT ua.IsDeleted AND COALESCE(ua.IsCurrent, true) AND NOT c.IsDeleted ORDER BY ua.AccountNumber, c.ContactID;
+$$;
+
+CREATE OR REPLACE FUNCTION CPG_PostGatewayTransaction(p_transactionid varchar, p_transactiondate timestamp, p_transactiontype varchar, p_unitamount numeric, p_totalamount numeric,
+  p_lockboxcode varchar, p_customerid integer, p_clientid integer, p_unitid integer, p_unitaccountid integer, p_contactid integer, p_nameoption integer, p_status varchar, p_hmac varchar)
+RETURNS void LANGUAGE sql AS $$
+  INSERT INTO GatewayTransactions (TransactionID, TransactionDate, TransactionType, UnitAmount, TotalAmount, LockboxCode, CustomerID, ClientID, UnitID, UnitAccountID, ContactID,
+                                   NameOption, Status, HMAC, Posted)
+  VALUES (p_transactionid, p_transactiondate, p_transactiontype, p_unitamount, p_totalamount, p_lockboxcode, p_customerid, p_clientid, p_unitid, p_unitaccountid, p_contactid,
+          p_nameoption, p_status, p_hmac, true)
+  ON CONFLICT (TransactionID) DO UPDATE SET Status = EXCLUDED.Status, Posted = true;
+$$;
+
+CREATE OR REPLACE FUNCTION CPG_GetUnPostedTransactions()
+RETURNS TABLE (TransactionID varchar, TransactionDate timestamp, TransactionType varchar, UnitAmount numeric(19,4), TotalAmount numeric(19,4), LockboxCode varchar,
+               CustomerID integer, ClientID integer, UnitID integer, UnitAccountID integer, ContactID integer, NameOption integer, Status varchar, HMAC varchar)
+LANGUAGE sql AS $$
+  SELECT g.TransactionID, g.TransactionDate, g.TransactionType, g.UnitAmount, g.TotalAmount, g.LockboxCode, g.CustomerID, g.ClientID, g.UnitID, g.UnitAccountID, g.ContactID,
+         g.NameOption, g.Status, g.HMAC
+  FROM GatewayTransactions g WHERE NOT g.Posted ORDER BY g.TransactionDate;
+$$;
+
+CREATE OR REPLACE FUNCTION CPG_GetPendingTransactions()
+RETURNS TABLE (TransactionID varchar, UnitID integer, ContactID integer, NameOption integer, Status varchar, ClientID integer, UnitAccountID integer, TotalAmount numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT g.TransactionID, g.UnitID, g.ContactID, g.NameOption, g.Status, g.ClientID, g.UnitAccountID, g.TotalAmount FROM GatewayTransactions g
+  WHERE upper(COALESCE(g.Status, '')) NOT IN ('APPROVED', 'RETURNED', 'REFUNDED', 'CANCELLED') ORDER BY g.TransactionDate;
+$$;
+
+CREATE OR REPLACE FUNCTION CPG_UpdateTransaction(p_transactionid varchar, p_status varchar)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE GatewayTransactions SET Status = p_status WHERE TransactionID = p_transactionid;
+$$;
+
+-- MutualPay: the AP payments not yet submitted, and one marked submitted.
+CREATE OR REPLACE FUNCTION MP_GetPayments()
+RETURNS TABLE (PaymentID integer, ClientID integer, PaymentGLAccountID integer, PayeeName varchar, Amount numeric(19,4), PaymentDate timestamp, CheckNumber varchar)
+LANGUAGE sql AS $$
+  SELECT p.PaymentID, p.ClientID, p.PaymentGLAccountID, p.PayeeName, p.Amount, p.PaymentDate, p.CheckNumber FROM Payments p
+  WHERE NOT COALESCE(p.SubmittedToMutualPay, false) AND NOT COALESCE(p.Voided, false) AND NOT COALESCE(p.IsDeleted, false) ORDER BY p.ClientID, p.PaymentID;
+$$;
+
+CREATE OR REPLACE FUNCTION MP_UpdatePayment(p_paymentid integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE Payments SET SubmittedToMutualPay = true WHERE PaymentID = p_paymentid;
+$$;
+
+-- frmDepositEntry: whether payments on a homeowner account are held.
+CREATE OR REPLACE FUNCTION IsUnitAccountOnHold(p_unitaccountid integer)
+RETURNS TABLE (OnHold boolean) LANGUAGE sql AS $$
+  SELECT COALESCE((SELECT ua.OnHold FROM UnitAccounts ua WHERE ua.UnitAccountID = p_unitaccountid), false);
+$$;
+
+-- frmOtherDeposits: a client's GL accounts, income accounts marked.
+CREATE OR REPLACE FUNCTION LoadAllAccountsPlusIncome(p_clientid integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer, IsIncome boolean)
+LANGUAGE sql AS $$
+  SELECT a.AccountID, a.AccountNumber, a.AccountName, a.AccountTypeID, COALESCE(t.AccountType = 'Income', false)
+  FROM Accounts a LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+  WHERE a.ClientID = p_clientid AND NOT COALESCE(a.IsDeleted, false) ORDER BY a.AccountNumber;
+$$;
+
+-- 019 Import: each client's transaction accounts.
+CREATE OR REPLACE FUNCTION LoadAllClientTransactionAccounts()
+RETURNS TABLE (ClientID integer, TAcctID integer, TAcctName varchar, IsDefault boolean)
+LANGUAGE sql AS $$
+  SELECT l.ClientID, l.TAcctID, ta.TAcctName, COALESCE(l.IsDefault, false) FROM LinkClientToTransactionAccount l JOIN TransactionAccounts ta ON ta.TAcctID = l.TAcctID
+  WHERE NOT COALESCE(l.IsDeleted, false) ORDER BY l.ClientID, l.TAcctID;
+$$;
+
+-- 019 Import: a client's homeowner accounts and their contacts; all clients in short.
+CREATE OR REPLACE FUNCTION LoadAllUnitAccountsFromClientID(p_clientid integer)
+RETURNS SETOF UnitAccounts LANGUAGE sql AS $$
+  SELECT * FROM UnitAccounts WHERE ClientID = p_clientid AND NOT IsDeleted ORDER BY AccountNumber;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadAllUnitAccountContactsFromClientID(p_clientid integer)
+RETURNS TABLE (UnitAccountID integer, ContactID integer, FirstName varchar, LastName varchar, DisplayName varchar, IsPrimary boolean)
+LANGUAGE sql AS $$
+  SELECT l.UnitAccountID, c.ContactID, c.FirstName, c.LastName, (COALESCE(c.FirstName || ' ', '') || COALESCE(c.LastName, ''))::varchar, COALESCE(l.IsPrimary, false)
+  FROM LinkContactToUnitAccount l JOIN Contacts c ON c.ContactID = l.ContactID JOIN UnitAccounts ua ON ua.UnitAccountID = l.UnitAccountID
+  WHERE ua.ClientID = p_clientid AND NOT ua.IsDeleted AND NOT c.IsDeleted ORDER BY l.UnitAccountID, c.ContactID;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadShallowClients()
+RETURNS TABLE (ClientID integer, ClientName varchar, ClientCode varchar, DivisionID integer)
+LANGUAGE sql AS $$
+  SELECT c.ClientID, c.ClientName, c.ClientCode, c.DivisionID FROM Clients c WHERE NOT c.IsDeleted ORDER BY c.ClientName;
+$$;
+
+-- Clients a user may pick (frmClientSelect lists): active clients, of a division's parent when given.
+CREATE OR REPLACE FUNCTION LoadClientsShort(p_userid integer, p_divparentid integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, DivisionID integer)
+LANGUAGE sql AS $$
+  SELECT c.ClientID, c.ClientName, c.DivisionID FROM Clients c
+  WHERE NOT c.IsDeleted AND NOT c.InActive AND (COALESCE(p_divparentid, 0) = 0 OR c.DivisionID = p_divparentid) ORDER BY c.ClientName;
+$$;
+
+-- frmACH: the names an ACH definition may carry (the homeowner account's contacts).
+CREATE OR REPLACE FUNCTION LoadAllOwnerNamePossibilities(p_unitaccountid integer)
+RETURNS TABLE (ContactID integer, Name varchar) LANGUAGE sql AS $$
+  SELECT c.ContactID, (COALESCE(c.FirstName || ' ', '') || COALESCE(c.LastName, ''))::varchar FROM LinkContactToUnitAccount l JOIN Contacts c ON c.ContactID = l.ContactID
+  WHERE l.UnitAccountID = p_unitaccountid AND NOT c.IsDeleted ORDER BY c.ContactID;
+$$;
+
+-- frmDepositEntryBatchViewer (reverse a GL deposit): the GL entries of a transaction.
+CREATE OR REPLACE FUNCTION LoadGLTransactionDetail(p_transactionid integer)
+RETURNS TABLE (GLTransactionID integer, ClientID integer, PostingDate timestamp, Amount numeric(19,4), Description varchar, DebitGLAccountID integer, CreditGLAccountID integer,
+               CostCenterID integer, RefNumber varchar, BatchID integer, Reversed boolean, ReversalID integer, AddToDepositSlip boolean, GLDepositID integer)
+LANGUAGE sql AS $$
+  SELECT g.TransactionID, min(g.ClientID), min(g.PostingDate), max(g.Amount), min(g.Description)::varchar,
+         min(g.AccountID) FILTER (WHERE g.Debit), min(g.AccountID) FILTER (WHERE NOT g.Debit), min(g.CostCenterID), NULL::varchar, NULL::integer, false, 0,
+         EXISTS (SELECT 1 FROM DepositItems i WHERE i.GLTransactionID = g.TransactionID AND NOT i.IsDeleted), g.TransactionID
+  FROM GeneralLedger g WHERE g.TransactionID = p_transactionid AND NOT COALESCE(g.IsDeleted, false) GROUP BY g.TransactionID;
+$$;
+
+-- GL viewer / frmAppliedPaymentsBatchViewer: the homeowner accounts and transaction accounts of a
+-- GL transaction, with the payments applied in it.
+CREATE OR REPLACE FUNCTION LoadUnitTransactionAccountDetailsFromGL(p_transactionid integer)
+RETURNS TABLE (ID integer, ARTransactionID integer, PaymentTransactionID integer, UnitAccountID integer, AccountNumber varchar, TAcctID integer, ClientID integer,
+               PostingDate timestamp, Amount numeric(19,4), Description varchar, DisplayName varchar)
+LANGUAGE sql AS $$
+  SELECT a.ID, a.ARTransChargeID, a.ARTransPaymentID, t.UnitAccountID, ua.AccountNumber, t.TAcctID, t.ClientID, a.PostingDate, a.Amount, t.Description, payments_owner_name(t.UnitAccountID)
+  FROM AppliedPayments a JOIN ARTransactions t ON t.ARTransactionID = a.ARTransChargeID LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID
+  WHERE a.GLTransactionID = p_transactionid AND NOT COALESCE(a.IsDeleted, false)
+  UNION ALL
+  SELECT NULL, t.ARTransactionID, NULL, t.UnitAccountID, ua.AccountNumber, t.TAcctID, t.ClientID, t.PostingDate, t.Amount, t.Description, payments_owner_name(t.UnitAccountID)
+  FROM ARTransactions t LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID
+  WHERE t.GLTransactionID = p_transactionid AND NOT COALESCE(t.IsDeleted, false)
+    AND NOT EXISTS (SELECT 1 FROM AppliedPayments a WHERE a.GLTransactionID = p_transactionid AND NOT COALESCE(a.IsDeleted, false))
+  ORDER BY 5, 2;
+$$;
+
+-- Rolls back the GL entries of a transaction token (ARAutomation, central disbursing).
+CREATE OR REPLACE FUNCTION RollbackGLTransactions(p_transactionid integer)
+RETURNS void LANGUAGE sql AS $$
+  DELETE FROM GeneralLedger WHERE TransactionID = p_transactionid;
+$$;
+
+-- Delinquency statements: a homeowner account's owners on a transaction account, with the account's balance there.
+CREATE OR REPLACE FUNCTION GetStatementDetailsByTacct(p_unitaccountid integer, p_tacctid integer)
+RETURNS TABLE (UnitAccountID integer, TAcctID integer, ContactID integer, AccountNumber varchar, DisplayName varchar, r_Address1 varchar, r_Address2 varchar, r_UnitNumber varchar,
+               r_City varchar, r_State varchar, r_Zip varchar, Balance numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT ua.UnitAccountID, p_tacctid, c.ContactID, ua.AccountNumber, (COALESCE(c.FirstName || ' ', '') || COALESCE(c.LastName, ''))::varchar,
+         u.Address1, u.Address2, u.UnitNumber, u.City, u.State, u.ZipCode,
+         COALESCE((SELECT sum(t.Amount) FROM ARTransactions t WHERE t.UnitAccountID = ua.UnitAccountID AND (COALESCE(p_tacctid, 0) = 0 OR t.TAcctID = p_tacctid) AND NOT COALESCE(t.IsDeleted, false)), 0)
+  FROM UnitAccounts ua JOIN LinkContactToUnitAccount l ON l.UnitAccountID = ua.UnitAccountID JOIN Contacts c ON c.ContactID = l.ContactID LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  WHERE ua.UnitAccountID = p_unitaccountid ORDER BY c.ContactID;
+$$;
+
+-- frmDelinquency: the statements kept for a delinquency.
+CREATE OR REPLACE FUNCTION LoadAllStatements(p_refid integer, p_reftype integer)
+RETURNS TABLE (StatementID integer, StatementDate timestamp) LANGUAGE sql AS $$
+  SELECT s.StatementID, s.StatementDate FROM Statements s WHERE s.RefID = p_refid AND s.RefType = p_reftype ORDER BY s.StatementDate DESC;
+$$;
+
+-- frmDelinquency: documents kept for a delinquency.
+CREATE OR REPLACE FUNCTION LoadAllDocuments(p_refid integer, p_reftype integer)
+RETURNS TABLE (PDocID integer, Name varchar, DateCreated timestamp) LANGUAGE sql AS $$
+  SELECT d.PDocID, d.Name, d.DateCreated FROM PDocuments d WHERE d.RefID = p_refid AND d.RefType = p_reftype AND NOT COALESCE(d.IsDeleted, false) ORDER BY d.DateCreated DESC;
+$$;
+
+-- 019 Import: custom field values (0 inserts); output NewID.
+CREATE OR REPLACE FUNCTION WriteCustomFieldData(p_id integer, p_refid integer, p_reftype integer, p_cfid integer, p_cfvalue text, p_isdeleted boolean, p_userid integer)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE id integer := p_id;
+BEGIN
+  IF COALESCE(id, 0) = 0 THEN
+    SELECT d.ID INTO id FROM CFData d WHERE d.RefID = p_refid AND d.RefType = p_reftype AND d.CFID = p_cfid AND NOT COALESCE(d.IsDeleted, false) LIMIT 1;
+  END IF;
+  IF id IS NULL OR id = 0 THEN
+    INSERT INTO CFData (RefID, RefType, CFID, CFValue, IsDeleted, CreatedBy) VALUES (p_refid, p_reftype, p_cfid, p_cfvalue, COALESCE(p_isdeleted, false), p_userid)
+    RETURNING CFData.ID INTO id;
+  ELSE
+    UPDATE CFData SET CFValue = p_cfvalue, IsDeleted = COALESCE(p_isdeleted, false) WHERE CFData.ID = id;
+  END IF;
+  RETURN QUERY SELECT id;
+END $$;

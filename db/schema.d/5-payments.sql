@@ -426,3 +426,23 @@ CREATE TABLE IF NOT EXISTS LockboxDocuments (
   BatchID varchar(50),
   DateCreated timestamp DEFAULT LOCALTIMESTAMP
 );
+
+-- Payments made through the payment gateway, as the gateway reports them (CaliberGatewayPayLease).
+CREATE TABLE IF NOT EXISTS GatewayTransactions (
+  TransactionID varchar(50) PRIMARY KEY,
+  TransactionDate timestamp,
+  TransactionType varchar(50),
+  UnitAmount numeric(19,4),
+  TotalAmount numeric(19,4),
+  LockboxCode varchar(50),
+  CustomerID integer,
+  ClientID integer,
+  UnitID integer,
+  UnitAccountID integer,
+  ContactID integer,
+  NameOption integer,
+  Status varchar(50),
+  HMAC varchar(255),
+  Posted boolean NOT NULL DEFAULT false,
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP
+);
