@@ -17,35 +17,36 @@ BEGIN
              'cpg_getunpostedtransactions', 'cpg_postgatewaytransaction', 'cpg_updatetransaction', 'createnewdepositregister', 'createpospayfile', 'dat_getbbidsforlockboxreports',
              'dat_loadbbdataforreport', 'dat_validatebblockboxreports', 'deleteachdefinition', 'deletedefaultimportdefinitions', 'deleteinterestrunprocess', 'diag_fixoverapplicationsbyclient',
              'elmenia_commititems', 'elmenia_gettpaccounts', 'elmenia_gettpitems', 'elmenia_savenightlytransaction', 'getachopenbalancesbyclient', 'getachopenbalancesforprocessbyartransactionids',
-             'getallclientdelinquencystatuses', 'getalldelinquencyletterrecipients', 'getaraccountingbasisforclient', 'getbankdetailsfromlockboxcode', 'getbatchreport', 'getclientimportdetail',
-             'getcorrectpostingdateforcharge', 'getcountnotificationprocesses', 'getcouponqueueobjects', 'getcurrentmostadvanceddelstageid', 'getdataforrentalownertransactions', 'getdefaultimportdefinitions',
-             'getdeleteddeposititems', 'getdelinquencyitemcharges', 'getintegratedbanks', 'getisvalidlockboxbank', 'getlastlockboxrundateforbank', 'getlatefeeexceptionsbyclient',
-             'getlinkedpostingcodesbyip', 'getlinkedpostingcodesbylfp', 'getmanualreasonid', 'getnextbatchid', 'getnextsplitlinkid', 'getonetimeachclientsperbank',
-             'getopendepositid2', 'getpositivepayfilecolumnsbyoutputtype', 'getpositivepayfileconfigbyoutputtype', 'getpositivepayfileconfigcolumnvaluereplacements', 'getstatementdetailsbytacct', 'gettotalbrsfunitcount',
-             'gettotalbrunitcount', 'getunitaccountitemstoaddtodeposit', 'getvalidationbillingrecords', 'getvalidationfrequency', 'getvalidationpostingcodes', 'getvalidationpostingcodesbybank',
-             'isunitaccountonhold', 'lasttenbankbatchdatesbybank', 'loadachbatchitems', 'loadachdefinitions', 'loadallaccountsplusincome', 'loadallclientdelinquencyoverrides',
-             'loadallclientdelinquencyprocessess', 'loadallclienttransactionaccounts', 'loadalldelinquencystagefeeoverrides', 'loadalldelinquencystages', 'loadalldocuments', 'loadallownernamepossibilities',
-             'loadallstatements', 'loadallunitaccountcontactsfromclientid', 'loadallunitaccountsfromclientid', 'loadappliedpaymentsforopencharges', 'loadapplypaymentspostingcodes', 'loadartransactionsforexistingdelinquency',
-             'loadbankbatch', 'loadclientachdefinitions', 'loadclientachtransactionaccounts', 'loadclientcollectionpolicy', 'loadclientcoupondata', 'loadclientcoupontotal',
-             'loadclientdelinquencyprocessess', 'loadclientdelinquencysettings', 'loadclientprocessoverrides', 'loadclientqueuecoupondata', 'loadclientsshort', 'loadclientvalidationtransactionaccounts',
-             'loaddelinquencies', 'loaddelinquenciesunitaccount', 'loaddelinquency', 'loaddelinquencyactions', 'loaddelinquencyclientfeetypesettings', 'loaddelinquencyclients',
-             'loaddelinquencyclientsettings', 'loaddelinquencyfeetypes', 'loaddelinquencyopenprocessesbyclient', 'loaddelinquencypastpostings', 'loaddelinquencyprintbatches', 'loaddelinquencyprintbatchitems',
-             'loaddelinquencyprocessestoclosebyclient', 'loaddelinquencystage', 'loaddelinquencystagefeeoverrides', 'loaddelinquencystagemanualstatus', 'loaddelinquencysummarychargesmultiple', 'loaddelinquencysummarydocuments',
-             'loaddelinquencysummarynotes', 'loaddelinquencyvendors', 'loaddepositentrybatch', 'loaddeposits', 'loaddepositslipinfo', 'loaddepositslipsettings',
-             'loadgltransactiondetail', 'loadgrouplockboxcodes', 'loadinterestprocess', 'loadinterestprocesses', 'loadlastpaymentdatabyclientbytacct', 'loadlatefeeexceptions',
-             'loadlinkedruninterestprocesses', 'loadlockboxcodesforintegratedbank', 'loadlockboxrecord', 'loadlockboxrecordsbybankbatchid', 'loadlockboxreports', 'loadlockboxverificationdatabyclient',
-             'loadlockboxverificationdatabyclient_priorownerswithbalanceonly', 'loadmanualreasons', 'loadnewownercoupondata', 'loadnonstandardachsettings', 'loadopenbalancesbyclienttodate', 'loadopenchargesbyclientwithappliedinteresttodate',
-             'loadopenchargesbyunitaccount', 'loadopendelinquencychargesbyclientandpc', 'loadopendelinquencychargesbyclientshort', 'loadopendelinquencychargesbyunitaccount', 'loadopendepositsformultiple', 'loadpaymentsforpositivepayoutput',
-             'loadpendingachbatches', 'loadpendingachpaymentbatches', 'loadpostinginfobyacctnumandlockboxcode', 'loadprimarypaymentpostingcodeforclient', 'loadrentalgrouprentpostingcodes', 'loadrentalgrouprentpostingcodesbyclient',
-             'loadshallowclients', 'loadunappliedpayments', 'loadunitaccountautoapplydebits', 'loadunitaccountautoapplydebitsbyclient', 'loadunitaccountautoapplydebitsbyunitaccount', 'loadunitaccountpayments',
-             'loadunitaccountpaymentsbyclient', 'loadunitaccountpaymentsbyclientbyartid', 'loadunittransactionaccountdetailsfromgl', 'loadunprocessedlockboxbankbatchesbybankid', 'migratedeposititem', 'mp_getpayments',
-             'mp_updatepayment', 'payments_ach_batches', 'payments_coupon_rows', 'payments_delinquency_rows', 'payments_deposit_rows', 'payments_lockbox_codes',
-             'payments_lockbox_rows', 'payments_open_charges', 'payments_open_debits', 'payments_open_deposits', 'payments_open_items', 'payments_open_payments',
-             'payments_owner_name', 'payments_unitaccount_by_number', 'payments_validation_rows', 'postappliedinterestentry', 'reloaddelinquency', 'reloaddelinquencysummary',
-             'reopendeposititem', 'report_securitydeposits', 'reports_depositlisting', 'rollbackgltransactions', 'saveclientcollectionpolicy', 'savedefaultimportdefinition',
-             'savedelinquency', 'savedelinquencyprintbatch', 'savedelinquencyprintbatchitem', 'saveinterestprocess', 'saveinterestrunprocess', 'savelatefeeprocess',
-             'savemanualprocessreason', 'savepospayitem', 'savequeuedcoupon', 'sched_quavenopositivepay', 'setdelinquencywebaccessbyunitaccount', 'setquavenopospay',
-             'superadvancedelinquency', 'unitaccountachcount', 'updatestagedisplayorder', 'writecustomfielddata', 'writetolockboxdocumentstable']) LOOP
+             'getallclientdelinquencystatuses', 'getalldelinquencyletterrecipients', 'getaraccountingbasisforclient', 'getautofineviolations', 'getbankdetailsfromlockboxcode', 'getbatchreport',
+             'getclientimportdetail', 'getcorrectpostingdateforcharge', 'getcountnotificationprocesses', 'getcouponqueueobjects', 'getcurrentmostadvanceddelstageid', 'getdataforrentalownertransactions',
+             'getdefaultimportdefinitions', 'getdeleteddeposititems', 'getdelinquencyitemcharges', 'getintegratedbanks', 'getisvalidlockboxbank', 'getlastlockboxrundateforbank',
+             'getlatefeeexceptionsbyclient', 'getlinkedpostingcodesbyip', 'getlinkedpostingcodesbylfp', 'getmanualreasonid', 'getnextbatchid', 'getnextsplitlinkid',
+             'getonetimeachclientsperbank', 'getopendepositid2', 'getpositivepayfilecolumnsbyoutputtype', 'getpositivepayfileconfigbyoutputtype', 'getpositivepayfileconfigcolumnvaluereplacements', 'getstatementdetailsbytacct',
+             'gettotalbrsfunitcount', 'gettotalbrunitcount', 'getunitaccountitemstoaddtodeposit', 'getvalidationbillingrecords', 'getvalidationfrequency', 'getvalidationpostingcodes',
+             'getvalidationpostingcodesbybank', 'isunitaccountonhold', 'lasttenbankbatchdatesbybank', 'loadachbatchitems', 'loadachdefinitions', 'loadallaccountsplusincome',
+             'loadallclientdelinquencyoverrides', 'loadallclientdelinquencyprocessess', 'loadallclienttransactionaccounts', 'loadalldelinquencystagefeeoverrides', 'loadalldelinquencystages', 'loadalldocuments',
+             'loadallownernamepossibilities', 'loadallstatements', 'loadallunitaccountcontactsfromclientid', 'loadallunitaccountsfromclientid', 'loadappliedpaymentsforopencharges', 'loadapplypaymentspostingcodes',
+             'loadartransactionsforexistingdelinquency', 'loadbankbatch', 'loadclientachdefinitions', 'loadclientachtransactionaccounts', 'loadclientcollectionpolicy', 'loadclientcoupondata',
+             'loadclientcoupontotal', 'loadclientdelinquencyprocessess', 'loadclientdelinquencysettings', 'loadclientprocessoverrides', 'loadclientqueuecoupondata', 'loadclientsshort',
+             'loadclientvalidationtransactionaccounts', 'loaddelinquencies', 'loaddelinquenciesunitaccount', 'loaddelinquency', 'loaddelinquencyactions', 'loaddelinquencyclientfeetypesettings',
+             'loaddelinquencyclients', 'loaddelinquencyclientsettings', 'loaddelinquencyfeetypes', 'loaddelinquencyopenprocessesbyclient', 'loaddelinquencypastpostings', 'loaddelinquencyprintbatches',
+             'loaddelinquencyprintbatchitems', 'loaddelinquencyprocessestoclosebyclient', 'loaddelinquencystage', 'loaddelinquencystagefeeoverrides', 'loaddelinquencystagemanualstatus', 'loaddelinquencysummarychargesmultiple',
+             'loaddelinquencysummarydocuments', 'loaddelinquencysummarynotes', 'loaddelinquencyvendors', 'loaddepositentrybatch', 'loaddeposits', 'loaddepositslipinfo',
+             'loaddepositslipsettings', 'loadgltransactiondetail', 'loadgrouplockboxcodes', 'loadinterestprocess', 'loadinterestprocesses', 'loadlastpaymentdatabyclientbytacct',
+             'loadlatefeeexceptions', 'loadlinkedruninterestprocesses', 'loadlockboxcodesforintegratedbank', 'loadlockboxrecord', 'loadlockboxrecordsbybankbatchid', 'loadlockboxreports',
+             'loadlockboxverificationdatabyclient', 'loadlockboxverificationdatabyclient_priorownerswithbalanceonly', 'loadmanualreasons', 'loadnewownercoupondata', 'loadnonstandardachsettings', 'loadopenbalancesbyclienttodate',
+             'loadopenchargesbyclientwithappliedinteresttodate', 'loadopenchargesbyunitaccount', 'loadopendelinquencychargesbyclientandpc', 'loadopendelinquencychargesbyclientshort', 'loadopendelinquencychargesbyunitaccount', 'loadopendepositsformultiple',
+             'loadpaymentsforpositivepayoutput', 'loadpendingachbatches', 'loadpendingachpaymentbatches', 'loadpostinginfobyacctnumandlockboxcode', 'loadprimarypaymentpostingcodeforclient', 'loadrentalgrouprentpostingcodes',
+             'loadrentalgrouprentpostingcodesbyclient', 'loadshallowclients', 'loadtransaction_client', 'loadunappliedpayments', 'loadunitaccountautoapplydebits', 'loadunitaccountautoapplydebitsbyclient',
+             'loadunitaccountautoapplydebitsbyunitaccount', 'loadunitaccountpayments', 'loadunitaccountpaymentsbyclient', 'loadunitaccountpaymentsbyclientbyartid', 'loadunitcustomfields', 'loadunittransactionaccountdetailsfromgl',
+             'loadunprocessedlockboxbankbatchesbybankid', 'migratedeposititem', 'mp_getpayments', 'mp_updatepayment', 'payments_ach_batches', 'payments_coupon_rows',
+             'payments_delinquency_rows', 'payments_deposit_rows', 'payments_lockbox_codes', 'payments_lockbox_rows', 'payments_open_charges', 'payments_open_debits',
+             'payments_open_deposits', 'payments_open_items', 'payments_open_payments', 'payments_owner_name', 'payments_unitaccount_by_number', 'payments_validation_rows',
+             'postappliedinterestentry', 'reloaddelinquency', 'reloaddelinquencysummary', 'reopendeposititem', 'report_securitydeposits', 'reports_depositlisting',
+             'rollbackgltransactions', 'saveclientcollectionpolicy', 'savedefaultimportdefinition', 'savedelinquency', 'savedelinquencyprintbatch', 'savedelinquencyprintbatchitem',
+             'saveinterestprocess', 'saveinterestrunprocess', 'savelatefeeprocess', 'savemanualprocessreason', 'savepospayitem', 'savequeuedcoupon',
+             'sched_quavenopositivepay', 'setdelinquencywebaccessbyunitaccount', 'setquavenopospay', 'superadvancedelinquency', 'unitaccountachcount', 'updatestagedisplayorder',
+             'writecustomfielddata', 'writetolockboxdocumentstable']) LOOP
     EXECUTE 'DROP FUNCTION ' || f || ' CASCADE';
   END LOOP;
 END $$;
@@ -2051,3 +2052,38 @@ BEGIN
   END IF;
   RETURN QUERY SELECT id;
 END $$;
+
+-- 070 AutoFines: a client's compliance posting settings (ARTransactionClient(row)).
+CREATE OR REPLACE FUNCTION LoadTransaction_Client(p_clientid integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, ARBasis integer, ComplianceCostCenterID integer, CompliancePostingCodeID integer, ComplianceTransactionAccountID integer)
+LANGUAGE sql AS $$
+  SELECT c.ClientID, c.ClientName, c.ARBasis, c.ComplianceCostCenterID, c.CompliancePostingCodeID, c.ComplianceTransactionAccountID FROM Clients c WHERE c.ClientID = p_clientid;
+$$;
+
+-- 070 AutoFines: open violations whose item carries a fine assessed automatically, with the
+-- owner, the client's compliance settings and the last compliance charge on the account.
+CREATE OR REPLACE FUNCTION GetAutoFineViolations()
+RETURNS TABLE (ViolationID integer, ViolationNumber varchar, ClientID integer, ClientName varchar, GroupID integer, GroupCostCenterID integer, UnitAccountID integer,
+               Owner varchar, Address varchar, ItemName varchar, CategoryName varchar, StageName varchar, FineAmount numeric(19,4), AutoAssessFreq integer, AutoAssessNum integer,
+               LastFineDate timestamp, LastFineAmount numeric(19,4), ARBasis integer, ComplianceCostCenterID integer, CompliancePostingCodeID integer, ComplianceTransactionAccountID integer)
+LANGUAGE sql AS $$
+  SELECT v.ViolationID, v.ViolationNumber, v.ClientID, c.ClientName, v.GroupID, g.CostCenterID, v.UnitAccountID, payments_owner_name(v.UnitAccountID), u.Address1,
+         k.ItemName, kc.CategoryName, NULL::varchar, k.FineAmount, k.AutoAssessFreq, k.AutoAssessNum, lf.PostingDate, lf.Amount,
+         c.ARBasis, c.ComplianceCostCenterID, c.CompliancePostingCodeID, c.ComplianceTransactionAccountID
+  FROM Violations v JOIN KBItems k ON k.KBItemID = v.KBItemID JOIN Clients c ON c.ClientID = v.ClientID
+  LEFT JOIN KBCategories kc ON kc.KBCatID = k.KBCatID LEFT JOIN Groups g ON g.GroupID = v.GroupID LEFT JOIN Units u ON u.UnitID = v.UnitID
+  LEFT JOIN LATERAL (SELECT t.PostingDate, t.Amount FROM ARTransactions t WHERE t.UnitAccountID = v.UnitAccountID AND t.PostingCodeID = c.CompliancePostingCodeID
+                     AND NOT COALESCE(t.IsDeleted, false) ORDER BY t.PostingDate DESC LIMIT 1) lf ON true
+  WHERE v.ClosedDate IS NULL AND NOT COALESCE(v.IsDeleted, false) AND COALESCE(k.FineAmount, 0) > 0 AND COALESCE(k.AutoAssessFreq, 0) > 0
+  ORDER BY v.ClientID, v.ViolationID;
+$$;
+
+-- 019 frmDataMapperStandard: the custom fields of a client and group (their types, what they are kept on).
+CREATE OR REPLACE FUNCTION LoadUnitCustomFields(p_clientid integer, p_groupid integer)
+RETURNS TABLE (ID integer, CFDisplayName text, DataType integer, RefType integer)
+LANGUAGE sql AS $$
+  SELECT DISTINCT t.ID, t.CFDisplayName, t.CFDataType, l.TargetRefType
+  FROM CFTypes t JOIN CFLinks l ON l.CFTypeID = t.ID AND NOT COALESCE(l.IsDeleted, false)
+  WHERE NOT COALESCE(t.IsDeleted, false) AND (l.RefID = p_clientid OR (COALESCE(p_groupid, 0) <> 0 AND l.RefID = p_groupid))
+  ORDER BY t.CFDisplayName;
+$$;
