@@ -589,7 +589,9 @@ DECLARE r record; ap record; excess numeric(19,4);
 BEGIN
   FOR r IN SELECT o.ARTransactionID, o.Amount, o.OpenAmount FROM payments_open_items() o
            WHERE o.ClientID = p_clientid AND ((o.Amount > 0 AND o.OpenAmount < 0) OR (o.Amount < 0 AND o.OpenAmount > 0)) LOOP
-    excess := abs(r.OpenAmount);
+    SELECT abs(o.OpenAmount) INTO excess FROM payments_open_items() o
+    WHERE o.ARTransactionID = r.ARTransactionID AND ((o.Amount > 0 AND o.OpenAmount < 0) OR (o.Amount < 0 AND o.OpenAmount > 0));
+    CONTINUE WHEN excess IS NULL;
     FOR ap IN SELECT x.ID, x.Amount FROM AppliedPayments x WHERE NOT COALESCE(x.IsDeleted, false) AND x.Amount > 0
                 AND ((r.Amount > 0 AND x.ARTransChargeID = r.ARTransactionID) OR (r.Amount < 0 AND x.ARTransPaymentID = r.ARTransactionID))
               ORDER BY x.PostingDate DESC, x.ID DESC LOOP

@@ -140,4 +140,21 @@ Public Class PaymentsJobTests
                 End Sub)
     End Sub
 
+    ' Application of payments, the clean-up after it (ARAutomation.RunApplicationCleanup): where more
+    ' was applied to a charge than it holds, the latest applications are cut back to the charge's
+    ' amount; the payment that was applied twice keeps only what its charge takes.
+    <Fact>
+    Public Sub ApplicationCleanup_CutsTheLatestApplicationsBackToTheCharge()
+        Exec("DELETE FROM AppliedPayments; " &
+             "INSERT INTO AppliedPayments (ARTransChargeID, ARTransPaymentID, Amount, PostingDate, ApplicationType) VALUES " &
+             "(1, 4, 120, '2026-01-10', 0), (1, 4, 80, '2026-01-12', 0), (2, 5, 100, '2026-01-15', 0)")
+        Dim er As String = ""
+        Dim ara As New BelteLin.ARAutomation(SharedObjects.Globals.gUsr)
+        ara.RunApplicationCleanup(1, mDB.Data, er)
+        Assert.Equal("", er)
+        Dim ds As New DataSet
+        Assert.True(mDB.Data.SelectFill("SELECT ARTransChargeID || '|' || ARTransPaymentID || '|' || to_char(Amount, 'FM990.00') AS R FROM AppliedPayments WHERE NOT IsDeleted ORDER BY ID", "A", ds, er), er)
+        Assert.Equal({"1|4|120.00", "1|4|30.00", "2|5|100.00"}, ds.Tables("A").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("R"))).ToArray())
+    End Sub
+
 End Class
