@@ -104,7 +104,7 @@ Public Class PaymentsJobTests
     ' part, on what stays owed after the payment's date.
     <Fact>
     Public Sub InterestProcess_SavedAndLoaded_ChargesInterestOnTheOpenAssessments()
-        Exec("DELETE FROM AppliedPayments; DELETE FROM AppliedInterest; DELETE FROM InterestProcess_PostingCodes; DELETE FROM InterestProcesses; " &
+        Exec("DELETE FROM AppliedPayments; DELETE FROM AppliedInterest; DELETE FROM LateFeeExceptions; DELETE FROM InterestProcess_PostingCodes; DELETE FROM InterestProcesses; " &
              "INSERT INTO AppliedPayments (ARTransChargeID, ARTransPaymentID, Amount, PostingDate, ApplicationType) VALUES (2, 5, 100, '2026-01-15', 0)")
         Dim ip As New Delinquency.InterestProcess() With {.ClientID = 1, .Name = "Past-due interest", .Percentage = 18D, .Interval = AlmeVo.Enums.InterestIntervals.Annually,
                                                           .DaysLate = 30, .InterestPostingCodeID1 = 2, .AppliedPostingCodes = New ArrayList From {1}}
@@ -155,6 +155,26 @@ Public Class PaymentsJobTests
         Dim ds As New DataSet
         Assert.True(mDB.Data.SelectFill("SELECT ARTransChargeID || '|' || ARTransPaymentID || '|' || to_char(Amount, 'FM990.00') AS R FROM AppliedPayments WHERE NOT IsDeleted ORDER BY ID", "A", ds, er), er)
         Assert.Equal({"1|4|120.00", "1|4|30.00", "2|5|100.00"}, ds.Tables("A").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("R"))).ToArray())
+    End Sub
+
+    ' Interest skips an account while it has an interest exception that runs past the processing
+    ' date (ucLateFeeExceptions), and charges it again once the exception has ended.
+    <Fact>
+    Public Sub InterestProcess_SkipsAnAccountUnderAnInterestException()
+        Exec("DELETE FROM AppliedPayments; DELETE FROM LateFeeExceptions; DELETE FROM InterestProcess_PostingCodes; DELETE FROM InterestProcesses; " &
+             "INSERT INTO LateFeeExceptions (UnitAccountID, StartDate, EndDate, LateFee, Interest) VALUES (1, '2026-01-01', '2026-06-30', false, true)")
+        Dim ip As New Delinquency.InterestProcess() With {.ClientID = 1, .Name = "Past-due interest", .Percentage = 18D, .Interval = AlmeVo.Enums.InterestIntervals.Annually,
+                                                          .DaysLate = 30, .InterestPostingCodeID1 = 2, .AppliedPostingCodes = New ArrayList From {1}}
+        Dim er As String = ""
+        Assert.True(ip.Save(True, er), er)
+        Dim run = Function(onDate As Date) As String()
+                      Dim ds As New DataSet
+                      Assert.True(New Caliber.DelinquencyProcessing(SharedObjects.Globals.gUsr).RunInterestProcess(New ArrayList From {New Delinquency.InterestProcess(ip.InterestProcessID)}, ds, onDate, True,
+                                                                                                                  New Date(2000, 1, 1), True, False, Nothing, New List(Of Integer) From {1}, er), er)
+                      Return ds.Tables("Interest").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("AccountNumber"))).OrderBy(Function(x) x).ToArray()
+                  End Function
+        Assert.Equal({"WCH-0002", "WCH-0003"}, run(New Date(2026, 3, 2)))
+        Assert.Equal({"WCH-0001", "WCH-0002", "WCH-0003"}, run(New Date(2026, 7, 1)))
     End Sub
 
 End Class
