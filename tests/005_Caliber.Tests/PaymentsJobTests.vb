@@ -177,4 +177,28 @@ Public Class PaymentsJobTests
         Assert.Equal({"WCH-0001", "WCH-0002", "WCH-0003"}, run(New Date(2026, 7, 1)))
     End Sub
 
+    ' Deposits: a closed register reopened from its items form (Reopen) is open again, without its
+    ' deposit date, and the deposits viewer's open-only list holds it.
+    <Fact>
+    Public Sub DepositRegister_ReopenedFromItsItems_IsListedOpenAgain()
+        Exec("DELETE FROM DepositItems; DELETE FROM Deposits; " &
+             "INSERT INTO Deposits (ClientID, BankAccountID, UserID, IsOpen, OpenDate, DepositDate) VALUES (1, 1, 1, false, '2026-01-20', '2026-02-01')")
+        Dim deposits = Function(filter As Integer) As DataRow()
+                           Dim ds As New DataSet, er As String = ""
+                           Assert.True(mDB.Data.SelectFill("EXEC LoadDeposits 0, 1, " & filter & ", 1", "D", ds, er), er)
+                           Return ds.Tables("D").Rows.Cast(Of DataRow).ToArray()
+                       End Function
+        Assert.Empty(deposits(0))
+        Dim closed As New Common_Objects.Deposit(Assert.Single(deposits(1)))
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmDepositItems(closed)
+                        GetType(Caliber.frmDepositItems).GetMethod("bbiReopen_ItemClick", Any).Invoke(f, {Nothing, Nothing})
+                    End Using
+                End Sub)
+        Dim reopened As New Common_Objects.Deposit(Assert.Single(deposits(0)))
+        Assert.Equal(closed.DepositID, reopened.DepositID)
+        Assert.True(reopened.IsOpen)
+        Assert.True(reopened.DepositDate < New Date(2000, 2, 2))
+    End Sub
+
 End Class
