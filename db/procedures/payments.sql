@@ -1112,13 +1112,21 @@ LANGUAGE sql AS $$
   WHERE l.ClientID = p_clientid ORDER BY p.ProcessName, pc.PostingCode;
 $$;
 
--- DelinquencyProcessing: every client's process links (the caller also reads a second set, the
--- fee-type links, which the stand-in's one result set cannot carry; see LoadDelinquencyClientFeeTypeSettings).
+-- DelinquencyProcessing: every client's links of delinquency processes (DPLinks) and of fee types
+-- (DFTLinks) to posting codes: two result sets, each handed over as a cursor (the stand-in reads
+-- a procedure's cursors as its result sets).
 CREATE OR REPLACE FUNCTION LoadClientDelinquencySettings()
-RETURNS TABLE (DelinquencyProcessID integer, ClientID integer, PostingCodeID integer)
-LANGUAGE sql AS $$
-  SELECT l.DelinquencyProcessID, l.ClientID, l.PostingCodeID FROM LinkClientPCtoDelinquencyProcess l ORDER BY l.ClientID, l.DelinquencyProcessID;
-$$;
+RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+BEGIN
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadclientdelinquencysettings_dp') THEN EXECUTE 'CLOSE loadclientdelinquencysettings_dp'; END IF;
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadclientdelinquencysettings_dft') THEN EXECUTE 'CLOSE loadclientdelinquencysettings_dft'; END IF;
+  EXECUTE 'DECLARE loadclientdelinquencysettings_dp CURSOR WITH HOLD FOR
+    SELECT l.DelinquencyProcessID, l.ClientID, l.PostingCodeID FROM LinkClientPCtoDelinquencyProcess l ORDER BY l.ClientID, l.DelinquencyProcessID';
+  EXECUTE 'DECLARE loadclientdelinquencysettings_dft CURSOR WITH HOLD FOR
+    SELECT l.FeeTypeID, l.ClientID, l.PostingCodeID FROM LinkClientPCtoDelinquencyFeeType l ORDER BY l.ClientID, l.FeeTypeID';
+  RETURN NEXT 'loadclientdelinquencysettings_dp';
+  RETURN NEXT 'loadclientdelinquencysettings_dft';
+END $$;
 
 -- frmDelinquencyClientSelect: the clients the user may run delinquency for, with how many
 -- processes and fee types each has configured.
