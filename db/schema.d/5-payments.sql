@@ -288,37 +288,6 @@ CREATE TABLE IF NOT EXISTS PositivePayFileColumnValueReplacements (
   TextToReplace varchar(100)
 );
 
--- A bank's overrides of NACHA header fields (NonStandardACHSetting).
-CREATE TABLE IF NOT EXISTS NonStandardACHSettings (
-  ID serial PRIMARY KEY,
-  BankID integer,
-  RecordType integer,
-  SettingTypeID integer,
-  OverrideValue varchar(100)
-);
-
--- Delinquency processes (DelinquencyProcess(row)); their stages are DelinquencyStages.
-CREATE TABLE IF NOT EXISTS DelinquencyProcesses (
-  ProcessID serial PRIMARY KEY,
-  ProcessName varchar(100),
-  ProcessType integer NOT NULL DEFAULT 0,
-  ProcessOrder integer NOT NULL DEFAULT 0,
-  SingleStepProcess boolean NOT NULL DEFAULT false,
-  CombineFees boolean NOT NULL DEFAULT false,
-  GroupTransactions boolean NOT NULL DEFAULT false,
-  DaysToStartProcess integer NOT NULL DEFAULT 0,
-  MinimumBalance numeric(19,4) NOT NULL DEFAULT 0,
-  MaximumBalance numeric(19,4) NOT NULL DEFAULT 0,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
-
--- Kinds of delinquency fees (DelinquencyFeeType(row)).
-CREATE TABLE IF NOT EXISTS DelinquencyFeeTypes (
-  FeeTypeID serial PRIMARY KEY,
-  FeeTypeName varchar(100),
-  IsDeleted boolean NOT NULL DEFAULT false
-);
-
 -- Reasons a delinquency is processed by hand only (frmManualProcessReason, GetManualReasonID).
 CREATE TABLE IF NOT EXISTS ManualProcessReasons (
   ID serial PRIMARY KEY,
@@ -426,5 +395,54 @@ CREATE TABLE IF NOT EXISTS AppliedInterest (
   ClientID integer,
   Amount numeric(19,4),
   CreatedBy integer,
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP
+);
+
+-- A bank's nightly account transactions (Western Alliance; ELMENIA_SaveNightlyTransaction) and
+-- the lockbox check images named for the records (WriteToLockboxDocumentsTable).
+CREATE TABLE IF NOT EXISTS ELMENIANightlyTransactions (
+  ID serial PRIMARY KEY,
+  AccountNumber varchar(50),
+  CheckNumber integer,
+  Description text,
+  ExternalTransactionCode varchar(50),
+  InstitutionNumber varchar(50),
+  IsCheckTransaction boolean NOT NULL DEFAULT false,
+  PostedDate timestamp,
+  TraceNumber varchar(50),
+  TransactionAmount numeric(19,4),
+  TransactionCodeDescription text,
+  TransactionCodeType varchar(50),
+  TransactionDate timestamp,
+  TransactionID integer,
+  Committed boolean NOT NULL DEFAULT false,
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP
+);
+
+CREATE TABLE IF NOT EXISTS LockboxDocuments (
+  ID serial PRIMARY KEY,
+  CheckID integer,
+  TicketCheckID integer,
+  BatchID varchar(50),
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP
+);
+
+-- Payments made through the payment gateway, as the gateway reports them (CaliberGatewayPayLease).
+CREATE TABLE IF NOT EXISTS GatewayTransactions (
+  TransactionID varchar(50) PRIMARY KEY,
+  TransactionDate timestamp,
+  TransactionType varchar(50),
+  UnitAmount numeric(19,4),
+  TotalAmount numeric(19,4),
+  LockboxCode varchar(50),
+  CustomerID integer,
+  ClientID integer,
+  UnitID integer,
+  UnitAccountID integer,
+  ContactID integer,
+  NameOption integer,
+  Status varchar(50),
+  HMAC varchar(255),
+  Posted boolean NOT NULL DEFAULT false,
   DateCreated timestamp DEFAULT LOCALTIMESTAMP
 );
