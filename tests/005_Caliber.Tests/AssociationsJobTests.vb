@@ -175,10 +175,13 @@ Public Class AssociationsJobTests
                     app = CType(GetType(Caliber.frmRentalApplication).GetMethod("LoadApplicant", Any).Invoke(f, {7}), Common_Objects.Applicant)
                 End Sub)
         Assert.Equal("Rita|Moreno|rita@example.com|1250.00|True", app.FirstName1 & "|" & app.LastName1 & "|" & app.Email1 & "|" & CDec(app.CurrentRent).ToString("0.00", Globalization.CultureInfo.InvariantCulture) & "|" & app.Smoker)
-        Dim ds As New DataSet, er As String = ""
-        Assert.True(mDB.Data.SelectFill("EXEC LoadApplicants_Toolbox 1, 0, 0", "Appl", ds, er), er)
-        Assert.Equal(1, ds.Tables("Appl").Rows.Count)
-        Assert.Equal("7|Rita Moreno|Pending|14 Willow Ln", String.Join("|", ds.Tables("Appl").Rows(0)("ApplicantID"), ds.Tables("Appl").Rows(0)("Applicant"), ds.Tables("Appl").Rows(0)("Status"), ds.Tables("Appl").Rows(0)("Unit")))
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmApplicants()
+                        f.LoadForm()
+                        Dim t = CType(CType(Member(f, "gcMain"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
+                        Assert.Equal({"7|Rita Moreno|Pending|14 Willow Ln"}, t.Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r("ApplicantID"), r("Applicant"), r("Status"), r("Unit"))).ToArray())
+                    End Using
+                End Sub)
     End Sub
 
     ' Contacts: the group's contact list shows each current account's contacts with their home
@@ -186,7 +189,7 @@ Public Class AssociationsJobTests
     <Fact>
     Public Sub GroupContactList_ShowsTheGroupsContactsWithTheirHomes()
         Exec("DELETE FROM LinkContactToUnitAccount WHERE ContactID >= 101; DELETE FROM Contacts WHERE ContactID >= 101;" &
-             "INSERT INTO Contacts (ContactID, FirstName1, LastName1, DisplayName) VALUES (101, 'Rosa', 'Diaz', 'Rosa Diaz'), (102, 'Old', 'Owner', 'Old Owner');" &
+             "INSERT INTO Contacts (ContactID, FirstName1, LastName1, DisplayName) VALUES (101, 'Rosa', 'Diaz', 'Rosa Diaz');" &
              "INSERT INTO LinkContactToUnitAccount (ContactID, UnitAccountID, IsOccupant, IsRenter) VALUES (101, 2, true, true)")
         Sta.Run(Sub()
                     Using f As New Caliber.frmContactList()
