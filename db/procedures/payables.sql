@@ -311,3 +311,1120 @@ $$;
 -- frmInvoiceViewer (approve, new AP process): the same arguments as ApproveInvoice.
 CREATE OR REPLACE FUNCTION AP_ApproveInvoiceFromViewer(Level integer, InvoiceID integer, ClientID integer, ApprovalDate timestamp, FinalApproval integer, UserID integer) RETURNS void
 LANGUAGE sql AS $$ SELECT ApproveInvoice($1, $2, $3, $4, $5, $6) $$;
+
+-- ===== Paying invoices, printing checks, the payment viewer =====
+
+-- A check number as a number (Payments.CheckNumber is text; a non-numeric one counts as 0).
+CREATE OR REPLACE FUNCTION ap_checknum(CheckNumber text) RETURNS bigint
+LANGUAGE sql IMMUTABLE AS $$ SELECT CASE WHEN $1 ~ '^[0-9]{1,18}$' THEN $1::bigint ELSE 0 END $$;
+
+-- A payment as Payment(dr) and the payment viewer read it, with its association, account and
+-- (for one invoice) the invoice it pays.
+CREATE OR REPLACE FUNCTION ap_paymentrows(PaymentID integer, InvoiceID integer) RETURNS TABLE (
+  PaymentID integer, ClientID integer, ClientName varchar, PaymentGLAccountID integer, AccountID integer, AccountNumber varchar, AccountName varchar,
+  BankAccountNumber varchar, PaymentCCID integer, CostCenterName varchar, PayeeName varchar, PayeeType integer, PayeeID integer, PaymentType integer,
+  CheckNumber bigint, CheckNumberSeries integer, Amount numeric, PaymentDate timestamp, Memo varchar, PayeeAddress varchar,
+  Address1 varchar, Address2 varchar, City varchar, State varchar, Zip varchar, Country varchar,
+  Printed boolean, GLTransactionID integer, APBasis integer, ARBasis integer, Voided boolean, VoidDate timestamp, VoidReason varchar, BatchID integer,
+  Manual boolean, FromAPI boolean, AcceptedAPI boolean, StopPayment boolean, StopPaymentBy integer, StopPaymentDate timestamp, StopPaymentReason varchar,
+  Reconciled boolean, InvoiceID integer, InvoiceNumber varchar, ILICostCenterID integer, ILIDescription varchar, PostingCodeID integer, TAcctID integer,
+  MCBClientID integer, State_ integer, ELMENIATransactionID varchar, AvidPaymentId varchar, IsAvidFinalState boolean, BatchPaymentStatus integer,
+  SubmissionDate timestamp, SubmissionDateOffset integer, VendorCode varchar, Description varchar, PostedDate timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT p.PaymentID, p.ClientID, c.ClientName, p.PaymentGLAccountID, p.PaymentGLAccountID, a.AccountNumber, a.AccountName,
+    a.BankAccountNumber, p.PaymentCCID, cc.CostCenterName, p.PayeeName, p.PayeeType, p.PayeeID, p.PaymentType,
+    ap_checknum(p.CheckNumber::text), p.CheckNumberSeries, p.Amount, p.PaymentDate, p.Memo, p.PayeeAddress,
+    pa.Address1, pa.Address2, pa.City, pa.State, pa.Zip, pa.Country,
+    p.Printed, p.GLTransactionID, p.APBasis, p.APBasis, p.Voided, p.VoidDate, p.VoidReason, p.BatchID,
+    p.Manual, p.FromAPI, p.AcceptedAPI, p.StopPayment, p.StopPaymentBy, p.StopPaymentDate, p.StopPaymentReason,
+    p.Reconciled, li.InvoiceID, li.InvoiceNumber, li.CostCenterID, li.Description, li.PostingCodeID, 0,
+    0, 0, NULL::varchar, NULL::varchar, false, 0,
+    NULL::timestamp, 0, v.VendorCode, p.Memo, p.PaymentDate
+  FROM Payments p
+  LEFT JOIN Clients c ON c.ClientID = p.ClientID
+  LEFT JOIN Accounts a ON a.AccountID = p.PaymentGLAccountID
+  LEFT JOIN CostCenters cc ON cc.CostCenterID = p.PaymentCCID
+  LEFT JOIN Vendors v ON p.PayeeType = 14 AND v.VendorID = p.PayeeID
+  LEFT JOIN LATERAL (SELECT * FROM GetPayeeAddress(p.PayeeType, p.PayeeID) LIMIT 1) pa ON true
+  LEFT JOIN LATERAL (SELECT i.InvoiceID, i.InvoiceNumber, l.CostCenterID, l.Description, l.PostingCodeID
+                     FROM LinkInvoiceToPayment k JOIN Invoices i ON i.InvoiceID = k.InvoiceID
+                     LEFT JOIN InvoiceLineItems l ON l.InvoiceID = i.InvoiceID AND NOT l.IsDeleted
+                     WHERE k.PaymentID = p.PaymentID AND NOT k.IsDeleted AND ($2 IS NULL OR k.InvoiceID = $2)
+                     ORDER BY i.InvoiceID, l.LineItemID LIMIT 1) li ON true
+  WHERE ($1 IS NULL OR p.PaymentID = $1) AND ($2 IS NULL OR li.InvoiceID = $2) AND NOT p.IsDeleted
+$$;
+CREATE OR REPLACE VIEW APPaymentRow AS SELECT * FROM ap_paymentrows(NULL, NULL) WHERE false;
+
+-- The address checks go to: a vendor's (and its remit-to address), an other payee's, or a homeowner
+-- account's home (with its unit number).
+CREATE OR REPLACE FUNCTION GetPayeeAddress(PayeeType integer, PayeeID integer) RETURNS TABLE (PayeeName varchar, Address1 varchar, Address2 varchar,
+  City varchar, State varchar, Zip varchar, Country varchar, UnitNumber varchar, RemitAddress1 varchar, RemitAddress2 varchar, RemitCity varchar,
+  RemitState varchar, RemitZip varchar, RemitCountry varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT v.CompanyName, v.Address1, v.Address2, v.City, v.State, v.Zip, v.Country, NULL::varchar,
+    v.RemitAddress1, v.RemitAddress2, v.RemitCity, v.RemitState, v.RemitZip, v.RemitCountry
+  FROM Vendors v WHERE $1 = 14 AND v.VendorID = $2
+  UNION ALL
+  SELECT o.PayeeName, o.Address1, o.Address2, o.City, o.State, o.Zip, o.Country, NULL, NULL, NULL, NULL, NULL, NULL, NULL
+  FROM OtherPayees o WHERE $1 = 402 AND o.PayeeID = $2
+  UNION ALL
+  SELECT ap_payeename(13, ua.UnitAccountID), u.Address1, NULL, u.City, u.State, u.ZipCode, u.Country, u.UnitNumber::varchar, NULL, NULL, NULL, NULL, NULL, NULL
+  FROM UnitAccounts ua JOIN Units u ON u.UnitID = ua.UnitID WHERE $1 = 13 AND ua.UnitAccountID = $2
+$$;
+
+-- CheckPrinting, frmPayment, OldWrapper: "EXEC LoadPayee <PayeeType>, <PayeeID>" -> PayeeName and address.
+CREATE OR REPLACE FUNCTION LoadPayee(PayeeType integer, PayeeID integer) RETURNS TABLE (PayeeName varchar, Address1 varchar, Address2 varchar,
+  City varchar, State varchar, Zip varchar, Country varchar, UnitNumber varchar, RemitAddress1 varchar, RemitAddress2 varchar, RemitCity varchar,
+  RemitState varchar, RemitZip varchar, RemitCountry varchar)
+LANGUAGE sql STABLE AS $$ SELECT * FROM GetPayeeAddress($1, $2) $$;
+
+-- Payment.Save, SaveNoPost: "SavePayment" with the payment's 22 values -> NewID. A new check
+-- (not a manual one with its own number) takes the next number of its bank account's series.
+CREATE OR REPLACE FUNCTION SavePayment(PaymentID integer, ClientID integer, PaymentGLAccountID integer, PaymentCCID integer, PayeeName text,
+  PayeeType integer, PayeeID integer, PaymentType integer, CheckNumber bigint, Amount numeric, PaymentDate timestamp, Memo text,
+  PayeeAddress text, Printed boolean, GLTransactionID integer, APBasis integer, Voided boolean, BatchID integer, Manual boolean,
+  FromAPI boolean, ManualCheckNumSeries integer, UserID integer)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE id integer := $1; num bigint := coalesce($9, 0);
+BEGIN
+  IF coalesce(id, 0) <= 0 THEN
+    IF num = 0 AND NOT coalesce($19, false) THEN
+      SELECT greatest(coalesce(max(ap_checknum(p.CheckNumber::text)) + 1, 0), coalesce(min(a.StartingCheckNumber), 1)) INTO num
+      FROM Accounts a LEFT JOIN Payments p ON p.PaymentGLAccountID = a.AccountID AND NOT p.IsDeleted
+      WHERE a.AccountID = $3;
+    END IF;
+    INSERT INTO Payments (ClientID, CheckNumber, CreatedBy) VALUES ($2, coalesce(num, 0)::text, $22) RETURNING Payments.PaymentID INTO id;
+  END IF;
+  UPDATE Payments p SET ClientID = $2, PaymentGLAccountID = coalesce($3, 0), PaymentCCID = coalesce($4, 0), PayeeName = $5,
+    PayeeType = coalesce($6, 0), PayeeID = coalesce($7, 0), PaymentType = coalesce($8, 0),
+    CheckNumber = CASE WHEN coalesce($9, 0) > 0 THEN $9::text ELSE p.CheckNumber END, Amount = coalesce($10, 0), PaymentDate = $11,
+    Memo = $12, PayeeAddress = $13, Printed = coalesce($14, false), GLTransactionID = coalesce($15, 0), APBasis = coalesce($16, 0),
+    Voided = coalesce($17, false), BatchID = coalesce($18, 0), Manual = coalesce($19, false), FromAPI = coalesce($20, false),
+    ManualCheckNumSeries = coalesce($21, 0), ModifiedBy = $22, LastModified = LOCALTIMESTAMP
+  WHERE p.PaymentID = id;
+  RETURN QUERY SELECT id;
+END $$;
+
+-- Payment.Save, 060: "EXEC GetPaymentCheckNumber <PaymentID>" -> the check number it was given.
+CREATE OR REPLACE FUNCTION GetPaymentCheckNumber(PaymentID integer) RETURNS TABLE (CheckNumber bigint)
+LANGUAGE sql STABLE AS $$ SELECT ap_checknum(p.CheckNumber::text) FROM Payments p WHERE p.PaymentID = $1 $$;
+
+-- Payment.Save (failed post), APTransaction: "EXEC ClearPayment <PaymentID>, <UserID>" voids the
+-- payment and frees what it paid.
+CREATE OR REPLACE FUNCTION ClearPayment(PaymentID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Payments SET Voided = true, VoidDate = LOCALTIMESTAMP, ModifiedBy = $2, LastModified = LOCALTIMESTAMP WHERE Payments.PaymentID = $1;
+  UPDATE AppliedPaymentsAP SET IsDeleted = true WHERE AppliedPaymentsAP.PaymentID = $1;
+  UPDATE LinkInvoiceToPayment SET IsDeleted = true WHERE LinkInvoiceToPayment.PaymentID = $1;
+$$;
+
+-- Payment.SaveInvoicePaymentLinks: "SaveInvoicePaymentLink <InvoiceID>, <PaymentID>".
+CREATE OR REPLACE FUNCTION SaveInvoicePaymentLink(InvoiceID integer, PaymentID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO LinkInvoiceToPayment (InvoiceID, PaymentID)
+  SELECT $1, $2 WHERE NOT EXISTS (SELECT 1 FROM LinkInvoiceToPayment k WHERE k.InvoiceID = $1 AND k.PaymentID = $2 AND NOT k.IsDeleted)
+$$;
+
+-- AppliedPaymentAP.Save: "SaveAppliedPaymentAP" @ID, @PaymentID, @InvoiceID, @LineItemID,
+-- @PaymentGLAccount, @CostCenterID, @Amount, @GLTransactionID, @UserID -> NewID.
+CREATE OR REPLACE FUNCTION SaveAppliedPaymentAP(ID integer, PaymentID integer, InvoiceID integer, LineItemID integer, PaymentGLAccount integer,
+  CostCenterID integer, Amount numeric, GLTransactionID integer, UserID integer) RETURNS TABLE (NewID integer)
+LANGUAGE plpgsql AS $$
+DECLARE id_ integer := $1;
+BEGIN
+  IF coalesce(id_, 0) <= 0 THEN
+    INSERT INTO AppliedPaymentsAP (PaymentID, CreatedBy) VALUES ($2, $9) RETURNING AppliedPaymentsAP.ID INTO id_;
+  END IF;
+  UPDATE AppliedPaymentsAP a SET PaymentID = $2, InvoiceID = $3, LineItemID = $4, PaymentGLAccount = coalesce($5, 0), CostCenterID = coalesce($6, 0),
+    Amount = coalesce($7, 0), GLTransactionID = coalesce($8, 0) WHERE a.ID = id_;
+  RETURN QUERY SELECT id_;
+END $$;
+
+-- frmPaymentHistory, frmInvoiceEntry, 080: "EXEC LoadPaymentsAP <InvoiceID>" -> the payments of an invoice.
+CREATE OR REPLACE FUNCTION LoadPaymentsAP(InvoiceID integer) RETURNS SETOF APPaymentRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_paymentrows(NULL, $1) ORDER BY PaymentDate, PaymentID $$;
+
+-- frmPaymentHistory, frmPayment, frmViewPayment, 060: "EXEC LoadPayment <PaymentID>" -> the payment.
+CREATE OR REPLACE FUNCTION LoadPayment(PaymentID integer) RETURNS SETOF APPaymentRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_paymentrows($1, NULL) $$;
+
+-- 060, 082: "[LoadPaymentByID]" @PaymentID -> the payment.
+CREATE OR REPLACE FUNCTION LoadPaymentByID(PaymentID integer) RETURNS SETOF APPaymentRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_paymentrows($1, NULL) $$;
+
+-- frmPaymentViewer: "EXEC LoadAllPaymentsAP <AccountID>, <all dates>, <start>, <end>, <all clients>,
+-- <ClientID>, <all accounts>, <show voids>, <UserID>" -> the payments in the range.
+CREATE OR REPLACE FUNCTION LoadAllPaymentsAP(AccountID integer, AllDates integer, StartDate timestamp, EndDate timestamp, AllClients integer,
+  ClientID integer, AllAccounts integer, ShowVoids integer, UserID integer) RETURNS SETOF APPaymentRow
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ap_paymentrows(NULL, NULL) p
+  WHERE (coalesce($2, 0) <> 0 OR p.PaymentDate BETWEEN $3 AND $4)
+    AND (coalesce($5, 0) <> 0 OR p.ClientID = $6)
+    AND (coalesce($7, 0) <> 0 OR p.PaymentGLAccountID = $1)
+    AND (coalesce($8, 0) <> 0 OR NOT p.Voided)
+  ORDER BY p.PaymentDate DESC, p.PaymentID DESC
+$$;
+
+-- frmPaymentViewerDetails, frmViewPayment, frmCDViewPayment: "EXEC LoadPaymentDetails <PaymentID>" ->
+-- what the payment paid on each line: invoice, account, cost center, description, amount.
+CREATE OR REPLACE FUNCTION LoadPaymentDetails(PaymentID integer) RETURNS TABLE (ID integer, PaymentID integer, InvoiceID integer, InvoiceNumber varchar,
+  LineItemID integer, AccountID integer, AccountName text, CostCenterID integer, CostCenterName varchar, Description varchar, Amount numeric, Applied numeric,
+  Balance numeric, VendorCode varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT ap.ID, ap.PaymentID, ap.InvoiceID, i.InvoiceNumber, ap.LineItemID, l.ExpenseGLAccountID, a.AccountNumber || ' - ' || a.AccountName,
+    ap.CostCenterID, cc.CostCenterName, l.Description, l.Amount, ap.Amount, l.Amount - ap.Amount, l.VendorCode
+  FROM AppliedPaymentsAP ap JOIN Invoices i ON i.InvoiceID = ap.InvoiceID
+  LEFT JOIN InvoiceLineItems l ON l.LineItemID = ap.LineItemID
+  LEFT JOIN Accounts a ON a.AccountID = l.ExpenseGLAccountID
+  LEFT JOIN CostCenters cc ON cc.CostCenterID = ap.CostCenterID
+  WHERE ap.PaymentID = $1 AND NOT ap.IsDeleted ORDER BY ap.InvoiceID, ap.LineItemID
+$$;
+
+-- frmPaymentViewerDetails, frmViewPayment, frmCDViewPayment: "EXEC LoadInvoicesLinkedToPayment <PaymentID>" -> its invoices.
+CREATE OR REPLACE FUNCTION LoadInvoicesLinkedToPayment(PaymentID integer) RETURNS SETOF APInvoiceRow
+LANGUAGE sql STABLE AS $$
+  SELECT r.* FROM ap_invoicerows(NULL) r WHERE r.InvoiceID IN (SELECT k.InvoiceID FROM LinkInvoiceToPayment k WHERE k.PaymentID = $1 AND NOT k.IsDeleted)
+  ORDER BY r.InvoiceID
+$$;
+
+-- frmPaymentViewerDetails (reissue): "EXEC LoadLineItemsForReissuedPayment <PaymentID>, <InvoiceID>" -> the
+-- invoice's lines the payment paid, each at what it paid.
+CREATE OR REPLACE FUNCTION LoadLineItemsForReissuedPayment(PaymentID integer, InvoiceID integer) RETURNS TABLE (LineItemID integer, InvoiceID integer,
+  VendorCodeID integer, VendorCode varchar, Description varchar, LongDescription text, ExpenseGLAccountID integer, Amount numeric, CostCenterID integer,
+  Quantity numeric, UnitOfMeasure varchar, UnitPrice numeric, Is1099Item boolean, Adjustment numeric, WorkOrderNumber varchar, PostingDate timestamp,
+  VendorCredit boolean, ManualVendorCredit boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT l.LineItemID, l.InvoiceID, l.VendorCodeID, l.VendorCode, l.Description, l.LongDescription, l.ExpenseGLAccountID, ap.Amount, l.CostCenterID,
+    l.Quantity, l.UnitOfMeasure, l.UnitPrice, l.Is1099Item, l.Adjustment, l.WorkOrderNumber, l.PostingDate, l.VendorCredit, l.ManualVendorCredit
+  FROM AppliedPaymentsAP ap JOIN InvoiceLineItems l ON l.LineItemID = ap.LineItemID
+  WHERE ap.PaymentID = $1 AND ap.InvoiceID = $2 AND NOT ap.IsDeleted ORDER BY l.LineItemID
+$$;
+
+-- PaymentItem, CommonClasses (check printing): "EXEC GetLineItemsWithBalances <InvoiceID>" -> the
+-- invoice's lines that still owe, with AmountApplied and RemainingBalance.
+CREATE OR REPLACE FUNCTION GetLineItemsWithBalances(InvoiceID integer) RETURNS TABLE (
+  LineItemID integer, InvoiceID integer, InvoiceNumber varchar, VendorCodeID integer, VendorCode varchar, Description varchar, LongDescription text,
+  ExpenseGLAccountID integer, ExpenseAccount text, Amount numeric, CostCenterID integer, CostCenterName varchar, Quantity numeric,
+  UnitOfMeasure varchar, UnitPrice numeric, Is1099Item boolean, Adjustment numeric, WorkOrderNumber varchar, PostingDate timestamp,
+  VendorCredit boolean, ManualVendorCredit boolean, AmountApplied numeric, RemainingBalance numeric, RecNextAmount numeric,
+  ROUnitAccountID integer, UnitID integer, PostingCodeID integer, GLTransactionID integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM LoadInvoiceLineItems($1) l WHERE l.RemainingBalance <> 0 $$;
+
+-- frmPayment: "EXEC GetAppliedPaymentsAP <LineItemID>" -> what payments applied to the line.
+CREATE OR REPLACE FUNCTION GetAppliedPaymentsAP(LineItemID integer) RETURNS TABLE (AmountApplied numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(sum(ap.Amount), 0) FROM AppliedPaymentsAP ap JOIN Payments p ON p.PaymentID = ap.PaymentID
+  WHERE ap.LineItemID = $1 AND NOT ap.IsDeleted AND NOT p.Voided
+$$;
+
+-- frmPayment, frmRecurringInvoices, frmMemorizedInvoices, frmSelectRecurringInvoice: "EXEC GetAccountName <AccountID>".
+CREATE OR REPLACE FUNCTION GetAccountName(AccountID integer) RETURNS TABLE (AccountName text)
+LANGUAGE sql STABLE AS $$ SELECT a.AccountNumber || ' - ' || a.AccountName FROM Accounts a WHERE a.AccountID = $1 $$;
+
+-- Many forms: "[GetCostCenterName]" @CostCenterID -> the name.
+CREATE OR REPLACE FUNCTION GetCostCenterName(CostCenterID integer) RETURNS TABLE (CostCenterName varchar)
+LANGUAGE sql STABLE AS $$ SELECT c.CostCenterName FROM CostCenters c WHERE c.CostCenterID = $1 $$;
+
+-- Payment viewer, check printing, vendor info: "EXEC GetBankAccountNumber <AccountID>".
+CREATE OR REPLACE FUNCTION GetBankAccountNumber(AccountID integer) RETURNS TABLE (BankAccountNumber varchar)
+LANGUAGE sql STABLE AS $$ SELECT a.BankAccountNumber FROM Accounts a WHERE a.AccountID = $1 $$;
+
+-- Check printing: "EXEC LoadBankFromAccountID <AccountID>" -> the bank of a bank account.
+CREATE OR REPLACE FUNCTION LoadBankFromAccountID(AccountID integer) RETURNS SETOF Banks
+LANGUAGE sql STABLE AS $$ SELECT b.* FROM Banks b JOIN Accounts a ON a.BankID = b.BankID WHERE a.AccountID = $1 $$;
+
+-- Check printing, frmGLViewer: "EXEC LoadGLAccount <AccountID>" -> the account.
+CREATE OR REPLACE FUNCTION LoadGLAccount(AccountID integer) RETURNS SETOF Accounts
+LANGUAGE sql STABLE AS $$ SELECT a.* FROM Accounts a WHERE a.AccountID = $1 $$;
+
+-- Check printing, frmReclassExpense: "EXEC GetAccountInfo <AccountID>, <0 number | 1 name>" -> that text.
+CREATE OR REPLACE FUNCTION GetAccountInfo(AccountID integer, Info integer) RETURNS TABLE (AccountInfo varchar)
+LANGUAGE sql STABLE AS $$ SELECT CASE WHEN coalesce($2, 0) = 0 THEN a.AccountNumber ELSE a.AccountName END FROM Accounts a WHERE a.AccountID = $1 $$;
+
+-- AccountPaymentCollection, 053: "EXEC GetAccountInfoWithBalance <ClientID>, <AccountID>" -> the account and its GL balance.
+CREATE OR REPLACE FUNCTION GetAccountInfoWithBalance(ClientID integer, AccountID integer) RETURNS TABLE (AccountID integer, AccountNumber varchar,
+  AccountName varchar, BankAccountNumber varchar, BankID integer, Balance numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.AccountNumber, a.AccountName, a.BankAccountNumber, a.BankID,
+    coalesce((SELECT sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END) FROM GeneralLedger g WHERE g.AccountID = a.AccountID AND NOT g.IsDeleted), 0)
+  FROM Accounts a WHERE a.AccountID = $2 AND a.ClientID = $1
+$$;
+
+-- APTransaction.VoidPayment: "EXEC LoadPaymentGLEntries <PaymentID>" -> the GL rows the payment posted.
+CREATE OR REPLACE FUNCTION LoadPaymentGLEntries(PaymentID integer) RETURNS SETOF GeneralLedger
+LANGUAGE sql STABLE AS $$
+  SELECT g.* FROM GeneralLedger g JOIN Payments p ON p.GLTransactionID = g.TransactionID AND p.GLTransactionID > 0
+  WHERE p.PaymentID = $1 AND NOT g.IsDeleted ORDER BY g.GLID
+$$;
+
+-- APTransaction.VoidPayment: "EXEC ReversePayment <PaymentID>, <TokenID>, <UserID>": the payment is
+-- voided under the reversal's GL transaction and what it paid is free again.
+CREATE OR REPLACE FUNCTION ReversePayment(PaymentID integer, TokenID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Payments SET Voided = true, VoidDate = LOCALTIMESTAMP, VoidGLTransactionID = coalesce($2, 0), ModifiedBy = $3, LastModified = LOCALTIMESTAMP
+  WHERE Payments.PaymentID = $1;
+  UPDATE AppliedPaymentsAP SET IsDeleted = true WHERE AppliedPaymentsAP.PaymentID = $1;
+$$;
+
+-- frmViewPayment, frmPaymentViewerDetails: "[StopPayment]" @PaymentID, @Reason, @EmployeeID.
+CREATE OR REPLACE FUNCTION StopPayment(PaymentID integer, Reason text, EmployeeID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Payments SET StopPayment = true, StopPaymentReason = $2, StopPaymentBy = coalesce($3, 0), StopPaymentDate = LOCALTIMESTAMP, LastModified = LOCALTIMESTAMP
+  WHERE Payments.PaymentID = $1
+$$;
+
+-- ===== Vendors =====
+
+-- A vendor as Vendor(dr) reads it: its columns and its web login.
+DROP VIEW IF EXISTS APVendorRow CASCADE;
+CREATE VIEW APVendorRow AS SELECT v.*, l.Username, l.Password FROM Vendors v LEFT JOIN Logins l ON l.LoginID = v.LoginID AND v.LoginID > 0;
+
+-- Vendor.Save: "SaveVendor" with the vendor's 58 values -> NewID.
+CREATE OR REPLACE FUNCTION SaveVendor(VendorID integer, VendorType integer, CompanyName text, dba text, Location text, PrimaryContactName text,
+  Phone text, Mobile text, Fax text, Email text, Website text, Facebook text, Twitter text, LinkedIn text, Address1 text, Address2 text, City text,
+  County text, State text, Zip text, Country text, RemitAddress1 text, RemitAddress2 text, RemitCity text, RemitState text, RemitZip text,
+  RemitCountry text, SameAsLocation boolean, VAcctNumber text, EIN text, StateTaxID text, VAcctTypeID integer, AcctTermsID integer,
+  CreditLimit numeric, CheckDisplayName text, PaymentTypesAccepted integer, Requires1099 boolean, Type1099 integer, BusinessLicense text,
+  ContractorLicense text, EDDRequired boolean, EDDReported boolean, IsSoleProprietor boolean, SoleProprietorName text, SSN text,
+  IsActive boolean, VendorCode text, CombinePayments boolean, InsuranceExempt boolean, ACHActive boolean, ACHBankName text,
+  ACHAccountNumber text, ACHRoutingNumber text, FedTaxID text, StateTaxIDNum text, SSNum text, CorporateAccountingPayee boolean, UserID integer)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE id integer := $1;
+BEGIN
+  IF coalesce(id, 0) <= 0 THEN
+    INSERT INTO Vendors (CompanyName, CreatedBy) VALUES (coalesce($3, ''), $58) RETURNING Vendors.VendorID INTO id;
+  END IF;
+  UPDATE Vendors v SET VendorType = coalesce($2, 0), CompanyName = coalesce($3, ''), DBA = $4, Location = $5, PrimaryContactName = $6,
+    Phone = $7, Mobile = $8, Fax = $9, Email = $10, Website = $11, Facebook = $12, Twitter = $13, LinkedIn = $14, Address1 = $15, Address2 = $16,
+    City = $17, County = $18, State = $19, Zip = $20, Country = $21, RemitAddress1 = $22, RemitAddress2 = $23, RemitCity = $24, RemitState = $25,
+    RemitZip = $26, RemitCountry = $27, SameAsLocation = coalesce($28, true), VAcctNumber = $29, EIN = $30, StateTaxID = $31,
+    VAcctTypeID = coalesce($32, 0), AcctTermsID = coalesce($33, 0), CreditLimit = coalesce($34, 0), CheckDisplayName = $35,
+    PaymentTypesAccepted = coalesce($36, 0), Requires1099 = coalesce($37, false), Type1099 = coalesce($38, 0), BusinessLicense = $39,
+    ContractorLicense = $40, EDDRequired = coalesce($41, false), EDDReported = coalesce($42, false), IsSoleProprietor = coalesce($43, false),
+    SoleProprietorName = $44, SSN = $45, IsActive = coalesce($46, true), VendorCode = $47, CombinePayments = coalesce($48, false),
+    InsuranceExempt = coalesce($49, false), ACHActive = coalesce($50, false), ACHBankName = $51, ACHAccountNumber = $52, ACHRoutingNumber = $53,
+    FedTaxID = $54, StateTaxIDNum = $55, SSNum = $56, CorporateAccountingPayee = coalesce($57, false), ModifiedBy = $58, LastModified = LOCALTIMESTAMP
+  WHERE v.VendorID = id;
+  RETURN QUERY SELECT id;
+END $$;
+
+-- Vendor management (frmDXMain): "EXEC LoadVendor <VendorID>" -> the vendor.
+CREATE OR REPLACE FUNCTION LoadVendor(VendorID integer) RETURNS SETOF APVendorRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM APVendorRow v WHERE v.VendorID = $1 $$;
+
+-- Vendor management, invoice entry, vendor credits: "EXEC LoadVendors" -> every vendor not deleted.
+CREATE OR REPLACE FUNCTION LoadVendors() RETURNS SETOF APVendorRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM APVendorRow v WHERE NOT v.IsDeleted ORDER BY v.CompanyName $$;
+
+-- frmInvoiceEntry, frmVendorCredit: "EXEC LoadVendorsByName <name>, <ClientID>" -> vendors of that name,
+-- with whether the association may use them (DoNotAllow) and whether they are assigned to it.
+CREATE OR REPLACE FUNCTION LoadVendorsByName(Name text, ClientID integer) RETURNS TABLE (VendorID integer, CompanyName varchar, VendorCode varchar,
+  DoNotAllow boolean, Assigned boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT v.VendorID, v.CompanyName, v.VendorCode, coalesce(va.DoNotAllow, v.DoNotAllow), va.VendorID IS NOT NULL
+  FROM Vendors v LEFT JOIN VendorAssignments va ON va.VendorID = v.VendorID AND va.RefType = 1 AND va.RefID = $2
+  WHERE lower(v.CompanyName) = lower($1) AND NOT v.IsDeleted ORDER BY v.VendorID
+$$;
+
+-- frmInvoiceEntry, frmVendorCredit: "EXEC LoadVendorsForClientShort <ClientID>" -> the vendors the
+-- association may use (assigned ones first).
+CREATE OR REPLACE FUNCTION LoadVendorsForClientShort(ClientID integer) RETURNS TABLE (VendorID integer, CompanyName varchar, VendorCode varchar,
+  CheckDisplayName varchar, AcctTermsID integer, PaymentTypesAccepted integer, CombinePayments boolean, Requires1099 boolean,
+  InsuranceExempt boolean, Assigned boolean, DoNotAllow boolean, AccountNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT v.VendorID, v.CompanyName, v.VendorCode, v.CheckDisplayName, v.AcctTermsID, v.PaymentTypesAccepted, v.CombinePayments, v.Requires1099,
+    v.InsuranceExempt, va.VendorID IS NOT NULL, coalesce(va.DoNotAllow, false), va.AccountNumber
+  FROM Vendors v LEFT JOIN VendorAssignments va ON va.VendorID = v.VendorID AND va.RefType = 1 AND va.RefID = $1
+  WHERE NOT v.IsDeleted AND v.IsActive AND NOT coalesce(va.DoNotAllow, false)
+  ORDER BY va.VendorID IS NULL, v.CompanyName
+$$;
+
+-- frmSelectVendors: "EXEC LoadVendorsForClientWithAssignment <ClientID>" -> every vendor with Assigned.
+CREATE OR REPLACE FUNCTION LoadVendorsForClientWithAssignment(ClientID integer) RETURNS TABLE (VendorID integer, CompanyName varchar, VendorCode varchar,
+  Assigned boolean, DoNotAllow boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT v.VendorID, v.CompanyName, v.VendorCode, va.VendorID IS NOT NULL, coalesce(va.DoNotAllow, false)
+  FROM Vendors v LEFT JOIN VendorAssignments va ON va.VendorID = v.VendorID AND va.RefType = 1 AND va.RefID = $1
+  WHERE NOT v.IsDeleted ORDER BY v.CompanyName
+$$;
+
+-- frmSelectVendors: "EXEC LoadVendorsForClientWithInvoices <ClientID>" -> VendorID of vendors with invoices there.
+CREATE OR REPLACE FUNCTION LoadVendorsForClientWithInvoices(ClientID integer) RETURNS TABLE (VendorID integer)
+LANGUAGE sql STABLE AS $$ SELECT DISTINCT i.PayeeID FROM Invoices i WHERE i.ClientID = $1 AND i.PayeeType = 14 AND NOT i.IsDeleted $$;
+
+-- frmSelectOrAddVendor: "[MCB_LoadVendors]" -> the vendors (id, name, code).
+CREATE OR REPLACE FUNCTION MCB_LoadVendors() RETURNS TABLE (VendorID integer, CompanyName varchar, VendorCode varchar)
+LANGUAGE sql STABLE AS $$ SELECT v.VendorID, v.CompanyName, v.VendorCode FROM Vendors v WHERE NOT v.IsDeleted ORDER BY v.CompanyName $$;
+
+-- Vendor management search: "EXEC LoadSearchData_Vendors" -> the vendors with their contact data.
+CREATE OR REPLACE FUNCTION LoadSearchData_Vendors() RETURNS SETOF APVendorRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM APVendorRow v WHERE NOT v.IsDeleted ORDER BY v.CompanyName $$;
+
+-- frmSelectVendors (XML export): "LoadVendorsForXML" <where text> -> the vendors (and, where the stand-in
+-- hands over one result set, without their contacts table V1).
+CREATE OR REPLACE FUNCTION LoadVendorsForXML(WhereClause text) RETURNS SETOF APVendorRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM APVendorRow v WHERE NOT v.IsDeleted ORDER BY v.CompanyName $$;
+
+-- frmVendors, frmDXMain: "EXEC [CheckVendorUsage] <VendorID>" -> how many invoices and payments name the vendor.
+CREATE OR REPLACE FUNCTION CheckVendorUsage(VendorID integer) RETURNS TABLE (UsageCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT ((SELECT count(*) FROM Invoices i WHERE i.PayeeType = 14 AND i.PayeeID = $1 AND NOT i.IsDeleted)
+        + (SELECT count(*) FROM Payments p WHERE p.PayeeType = 14 AND p.PayeeID = $1 AND NOT p.IsDeleted))::integer
+$$;
+
+-- frmVendors: "[MergeVendor]" @OldVendorID, @NewVendorID, @UserID: the old vendor's invoices, payments
+-- and assignments move to the new one, and the old one is deleted.
+CREATE OR REPLACE FUNCTION MergeVendor(OldVendorID integer, NewVendorID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Invoices SET PayeeID = $2 WHERE PayeeType = 14 AND PayeeID = $1;
+  UPDATE Payments SET PayeeID = $2 WHERE PayeeType = 14 AND PayeeID = $1;
+  UPDATE VendorAssignments a SET VendorID = $2 WHERE a.VendorID = $1
+    AND NOT EXISTS (SELECT 1 FROM VendorAssignments b WHERE b.VendorID = $2 AND b.RefType = a.RefType AND b.RefID = a.RefID);
+  DELETE FROM VendorAssignments WHERE VendorAssignments.VendorID = $1;
+  UPDATE Vendors SET IsDeleted = true, ModifiedBy = $3, LastModified = LOCALTIMESTAMP WHERE Vendors.VendorID = $1;
+$$;
+
+-- frmVendors (remit to rental owner): "EXEC [SaveNewVendorAssignments] <VendorID>, <ClientID>" assigns the vendor to the association.
+CREATE OR REPLACE FUNCTION SaveNewVendorAssignments(VendorID integer, ClientID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO VendorAssignments (VendorID, RefID, RefType) SELECT $1, $2, 1
+  WHERE NOT EXISTS (SELECT 1 FROM VendorAssignments a WHERE a.VendorID = $1 AND a.RefType = 1 AND a.RefID = $2)
+$$;
+
+-- Vendor.Save, frmInvoiceEntry: "EXEC SetVendorAssignment <VendorID>, <ItemType>, <ItemID>, <state>"
+-- (state 0 not assigned, 1 barred (DoNotAllow), 2 assigned); ItemType 1 a client.
+CREATE OR REPLACE FUNCTION SetVendorAssignment(VendorID integer, ItemType integer, ItemID integer, AssignState integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM VendorAssignments a WHERE a.VendorID = $1 AND a.RefType = CASE WHEN $2 = 14 THEN 1 ELSE $2 END AND a.RefID = $3;
+  INSERT INTO VendorAssignments (VendorID, RefType, RefID, DoNotAllow)
+  SELECT $1, CASE WHEN $2 = 14 THEN 1 ELSE $2 END, $3, $4 = 1 WHERE coalesce($4, 0) <> 0;
+$$;
+
+-- Vendor.LoadAssignments: "EXEC LoadVendorAssignmentsByVendorID <VendorID>" -> VendorID, RefID, RefType, DoNotAllow.
+CREATE OR REPLACE FUNCTION LoadVendorAssignmentsByVendorID(VendorID integer) RETURNS TABLE (VendorAssignmentID integer, VendorID integer, RefID integer,
+  RefType integer, DoNotAllow boolean, VendorType integer, VendorTypeID integer, ClientName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.VendorAssignmentID, a.VendorID, a.RefID, a.RefType, a.DoNotAllow, v.VendorType, v.VendorTypeID, c.ClientName
+  FROM VendorAssignments a JOIN Vendors v ON v.VendorID = a.VendorID LEFT JOIN Clients c ON a.RefType = 1 AND c.ClientID = a.RefID
+  WHERE a.VendorID = $1 ORDER BY a.VendorAssignmentID
+$$;
+
+-- Vendor.Save: "EXEC DeleteVendorToActivityTypes <VendorID>", then "EXEC InsertVendorToActivityType <VendorID>, <ActivityTypeID>".
+CREATE OR REPLACE FUNCTION DeleteVendorToActivityTypes(VendorID integer) RETURNS void
+LANGUAGE sql AS $$ DELETE FROM LinkVendorToActivityType l WHERE l.VendorID = $1 $$;
+CREATE OR REPLACE FUNCTION InsertVendorToActivityType(VendorID integer, ActivityTypeID integer) RETURNS TABLE (NewID integer)
+LANGUAGE sql AS $$ INSERT INTO LinkVendorToActivityType (VendorID, ActivityTypeID) VALUES ($1, $2) RETURNING LinkID $$;
+
+-- Vendor, ucVendorInfo: "EXEC LoadVendorToActivityTypes <VendorID>" -> the vendor's activity types.
+CREATE OR REPLACE FUNCTION LoadVendorToActivityTypes(VendorID integer) RETURNS TABLE (VendorID integer, ActivityTypeID integer, ActivityType varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT l.VendorID, l.ActivityTypeID, t.ActivityType FROM LinkVendorToActivityType l JOIN VendorActivityTypes t ON t.ActivityTypeID = l.ActivityTypeID
+  WHERE l.VendorID = $1 ORDER BY t.ActivityType
+$$;
+
+-- ucVendorInfo, frmVendorReportOptions: "EXEC LoadVendorActivityTypes" -> ActivityTypeID, ActivityType.
+CREATE OR REPLACE FUNCTION LoadVendorActivityTypes() RETURNS TABLE (ActivityTypeID integer, ActivityType varchar)
+LANGUAGE sql STABLE AS $$ SELECT t.ActivityTypeID, t.ActivityType FROM VendorActivityTypes t WHERE NOT t.IsDeleted ORDER BY t.ActivityType $$;
+
+-- ucVendorInfo: "[SaveVendorActivityType]" @ActivityType, @UserID -> the new type's ID.
+CREATE OR REPLACE FUNCTION SaveVendorActivityType(ActivityType text, UserID integer) RETURNS TABLE (NewID integer)
+LANGUAGE sql AS $$ INSERT INTO VendorActivityTypes (ActivityType, CreatedBy) VALUES ($1, $2) RETURNING ActivityTypeID $$;
+
+-- ucVendorInfo: "EXEC UpdateVendorActivityType <name>, <UserID>, <ActivityTypeID>" renames it -> rows changed.
+CREATE OR REPLACE FUNCTION UpdateVendorActivityType(ActivityType text, UserID integer, ActivityTypeID integer) RETURNS TABLE (RowsChanged integer)
+LANGUAGE sql AS $$
+  WITH u AS (UPDATE VendorActivityTypes t SET ActivityType = $1 WHERE t.ActivityTypeID = $3 RETURNING 1) SELECT count(*)::integer FROM u
+$$;
+
+-- Vendor.LoadNotes, ucVendorInfo: "EXEC LoadVendorNotes <VendorID>" -> the vendor's notes (Notes of type VendorNote).
+CREATE OR REPLACE FUNCTION LoadVendorNotes(VendorID integer) RETURNS SETOF Notes
+LANGUAGE sql STABLE AS $$ SELECT n.* FROM Notes n WHERE n.RefType = 16 AND n.RefID = $1 AND NOT n.IsDeleted ORDER BY n.NoteID DESC $$;
+
+-- frmVendorNotes: "EXEC LoadVendorNote <NoteID>" -> the note.
+CREATE OR REPLACE FUNCTION LoadVendorNote(NoteID integer) RETURNS SETOF Notes
+LANGUAGE sql STABLE AS $$ SELECT n.* FROM Notes n WHERE n.NoteID = $1 $$;
+
+-- Vendor.LoadMailingMatrix: "EXEC LoadMailingMatrix <UserType>, <ID>" -> the mailing preferences (none kept: no rows).
+CREATE OR REPLACE FUNCTION LoadMailingMatrix(UserType integer, RefID integer) RETURNS TABLE (MailingType integer, Mail boolean, Email boolean)
+LANGUAGE sql STABLE AS $$ SELECT 0, false, false WHERE false $$;
+
+-- Vendor.Load1099: "EXEC LoadVendor1099 <VendorID>" -> the vendor's 1099 adjustments.
+CREATE OR REPLACE FUNCTION LoadVendor1099(VendorID integer) RETURNS TABLE (ID integer, VendorID integer, ClientID integer, ClientName varchar,
+  Amount numeric, PostingDate timestamp, Description text, IsDeleted boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT x.ID, x.VendorID, x.ClientID, c.ClientName, x.Amount, x.PostingDate, x.Description, x.IsDeleted
+  FROM Vendor1099 x LEFT JOIN Clients c ON c.ClientID = x.ClientID WHERE x.VendorID = $1 AND NOT x.IsDeleted ORDER BY x.PostingDate
+$$;
+
+-- Vendor1099.Save: "SaveVendor1099" @ID, @VendorID, @ClientID, @Amount, @PostingDate, @Description, @IsDeleted, @UserID -> NewID.
+CREATE OR REPLACE FUNCTION SaveVendor1099(ID integer, VendorID integer, ClientID integer, Amount numeric, PostingDate timestamp, Description text,
+  IsDeleted boolean, UserID integer) RETURNS TABLE (NewID integer)
+LANGUAGE plpgsql AS $$
+DECLARE id_ integer := $1;
+BEGIN
+  IF coalesce(id_, 0) <= 0 THEN INSERT INTO Vendor1099 (VendorID, CreatedBy) VALUES ($2, $8) RETURNING Vendor1099.ID INTO id_; END IF;
+  UPDATE Vendor1099 x SET VendorID = $2, ClientID = coalesce($3, 0), Amount = coalesce($4, 0), PostingDate = $5, Description = $6,
+    IsDeleted = coalesce($7, false) WHERE x.ID = id_;
+  RETURN QUERY SELECT id_;
+END $$;
+
+-- VendorContact.Save: "SaveVendorContact" with the contact's values -> NewID.
+CREATE OR REPLACE FUNCTION SaveVendorContact(VContactID integer, VendorID integer, Name text, Title text, Phone text, Mobile text, Fax text, Email text,
+  CUserID text, CPassword text, IsPrimary boolean, MaintenanceCompany boolean, HourlyRate numeric, UserID integer) RETURNS TABLE (NewID integer)
+LANGUAGE plpgsql AS $$
+DECLARE id_ integer := $1;
+BEGIN
+  IF coalesce(id_, 0) <= 0 THEN INSERT INTO VendorContacts (VendorID, CreatedBy) VALUES ($2, $14) RETURNING VendorContacts.VContactID INTO id_; END IF;
+  UPDATE VendorContacts c SET VendorID = $2, Name = $3, Title = $4, Phone = $5, Mobile = $6, Fax = $7, Email = $8, UserID = $9, Password = $10,
+    IsPrimary = coalesce($11, false), MaintenanceCompany = coalesce($12, false), HourlyRate = coalesce($13, 0) WHERE c.VContactID = id_;
+  RETURN QUERY SELECT id_;
+END $$;
+
+-- VendorInsurance.Save: "SaveVendorInsurance" @InsuranceID, @VendorID, @InsuranceCompany, @PolicyNumber,
+-- @ExpirationDate, @HoldPaymentsOnExpiration, @Type, @UserID -> NewID.
+CREATE OR REPLACE FUNCTION SaveVendorInsurance(InsuranceID integer, VendorID integer, InsuranceCompany text, PolicyNumber text, ExpirationDate timestamp,
+  HoldPaymentsOnExpiration boolean, Type integer, UserID integer) RETURNS TABLE (NewID integer)
+LANGUAGE plpgsql AS $$
+DECLARE id_ integer := $1;
+BEGIN
+  IF coalesce(id_, 0) <= 0 THEN INSERT INTO VendorInsurance (VendorID, CreatedBy) VALUES ($2, $8) RETURNING VendorInsurance.InsuranceID INTO id_; END IF;
+  UPDATE VendorInsurance i SET VendorID = $2, InsuranceCompany = $3, PolicyNumber = $4, ExpirationDate = $5,
+    HoldPaymentsOnExpiration = coalesce($6, false), Type = coalesce($7, 0), LastModified = LOCALTIMESTAMP WHERE i.InsuranceID = id_;
+  RETURN QUERY SELECT id_;
+END $$;
+
+-- frmDXMain, frmInvoiceViewer: "EXEC [LoadAllVendorInsurance]" -> every policy with its vendor.
+CREATE OR REPLACE FUNCTION LoadAllVendorInsurance() RETURNS TABLE (InsuranceID integer, VendorID integer, CompanyName varchar, InsuranceCompany varchar,
+  PolicyNumber varchar, ExpirationDate timestamp, HoldPaymentsOnExpiration boolean, Type integer, InsuranceType varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT vi.InsuranceID, vi.VendorID, v.CompanyName, vi.InsuranceCompany, vi.PolicyNumber, vi.ExpirationDate, vi.HoldPaymentsOnExpiration, vi.Type, t.InsuranceType
+  FROM VendorInsurance vi JOIN Vendors v ON v.VendorID = vi.VendorID LEFT JOIN InsuranceTypes t ON t.InsuranceTypeID = vi.Type
+  WHERE NOT vi.IsDeleted ORDER BY v.CompanyName, vi.ExpirationDate
+$$;
+
+-- FrmManageInsuranceTypes, frmInsuranceInfo: "EXEC LoadInsuranceTypes" -> InsuranceTypeID, InsuranceType.
+CREATE OR REPLACE FUNCTION LoadInsuranceTypes() RETURNS TABLE (InsuranceTypeID integer, InsuranceType varchar)
+LANGUAGE sql STABLE AS $$ SELECT t.InsuranceTypeID, t.InsuranceType FROM InsuranceTypes t WHERE NOT t.IsDeleted ORDER BY t.InsuranceType $$;
+
+-- ucVendorInfo: "[GetVendorOpenInvoiceCount]" <VendorID> -> its invoices not voided and not fully paid.
+CREATE OR REPLACE FUNCTION GetVendorOpenInvoiceCount(VendorID integer) RETURNS TABLE (OpenCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT count(*)::integer FROM Invoices i
+  WHERE i.PayeeType = 14 AND i.PayeeID = $1 AND NOT i.Voided AND NOT i.IsDeleted AND (SELECT s.PaymentStatus FROM GetInvoicePaymentStatus(i.InvoiceID) s) < 2
+$$;
+
+-- ucVendorInfo: "CheckVendorClientInvoiceCount" @ClientID, @VendorID -> the vendor's invoices at the association.
+CREATE OR REPLACE FUNCTION CheckVendorClientInvoiceCount(ClientID integer, VendorID integer) RETURNS TABLE (InvoiceCount integer)
+LANGUAGE sql STABLE AS $$ SELECT count(*)::integer FROM Invoices i WHERE i.ClientID = $1 AND i.PayeeType = 14 AND i.PayeeID = $2 AND NOT i.IsDeleted $$;
+
+-- ucVendorInfo: "[GetVendorCodeCount]" @VendorID, @VendorCode -> other vendors using that code.
+CREATE OR REPLACE FUNCTION GetVendorCodeCount(VendorID integer, VendorCode text) RETURNS TABLE (CodeCount integer)
+LANGUAGE sql STABLE AS $$ SELECT count(*)::integer FROM Vendors v WHERE lower(v.VendorCode) = lower($2) AND v.VendorID <> coalesce($1, 0) AND NOT v.IsDeleted $$;
+
+-- ucVendorInfo: "[GetInvoicePaymentStatusesForVendor]" @VendorID -> InvoiceID and PaymentStatus of each invoice.
+CREATE OR REPLACE FUNCTION GetInvoicePaymentStatusesForVendor(VendorID integer) RETURNS TABLE (InvoiceID integer, PaymentStatus integer)
+LANGUAGE sql STABLE AS $$
+  SELECT i.InvoiceID, (SELECT s.PaymentStatus FROM GetInvoicePaymentStatus(i.InvoiceID) s) FROM Invoices i
+  WHERE i.PayeeType = 14 AND i.PayeeID = $1 AND NOT i.IsDeleted
+$$;
+
+-- ucVendorInfo: "EXEC [LoadInvoicesFromSinceDate] <PayeeType>, <PayeeID>, <from>, <UserID>, <corporate>" -> the payee's invoices since then.
+CREATE OR REPLACE FUNCTION LoadInvoicesFromSinceDate(PayeeType integer, PayeeID integer, FromDate timestamp, UserID integer, Corporate integer) RETURNS SETOF APInvoiceRow
+LANGUAGE sql STABLE AS $$
+  SELECT r.* FROM ap_invoicerows(NULL) r WHERE r.PayeeType = $1 AND r.PayeeID = $2 AND (r.InvoiceDate >= $3 OR $3 IS NULL) ORDER BY r.InvoiceDate DESC
+$$;
+
+-- ucVendorInfo: "EXEC LoadVendorAccountingTypes" -> the vendor account types (VAcctTypeID); none kept beyond the plain one.
+CREATE OR REPLACE FUNCTION LoadVendorAccountingTypes() RETURNS TABLE (VAcctTypeID integer, VAcctType varchar)
+LANGUAGE sql STABLE AS $$ SELECT DISTINCT v.VAcctTypeID, ('Type ' || v.VAcctTypeID)::varchar FROM Vendors v ORDER BY 1 $$;
+
+-- ===== Vendor credits and other payees =====
+
+-- A vendor credit as VendorCreditMemo(dr) and frmVendorCredits read it: what was applied and what is open.
+CREATE OR REPLACE FUNCTION ap_vendorcreditrows() RETURNS TABLE (VendorCreditID integer, ClientID integer, ClientName varchar, PayeeType integer,
+  PayeeID integer, VendorID integer, PayeeName varchar, CompanyName varchar, Description text, RefNumber varchar, Amount numeric, AppliedAmount numeric,
+  OpenBalance numeric, PostToGLDate timestamp, PostToGL boolean, EntryDate timestamp, CreditGLAccountID integer, DebitGLAccountID integer,
+  ExpenseGLAccount text, GLTransactionID integer, CostCenterID integer, Is1099Item boolean, APBasis integer)
+LANGUAGE sql STABLE AS $$
+  SELECT m.VendorCreditID, m.ClientID, c.ClientName, m.PayeeType, m.PayeeID, m.PayeeID, ap_payeename(m.PayeeType, m.PayeeID), ap_payeename(m.PayeeType, m.PayeeID),
+    m.Description, m.RefNumber, m.Amount, coalesce(x.Applied, 0), m.Amount - coalesce(x.Applied, 0), m.PostToGLDate, m.PostToGL, m.EntryDate,
+    m.CreditGLAccountID, m.DebitGLAccountID, a.AccountNumber || ' - ' || a.AccountName, m.GLTransactionID, m.CostCenterID, m.Is1099Item, coalesce(c.APBasis, 0)
+  FROM VendorCreditMemos m LEFT JOIN Clients c ON c.ClientID = m.ClientID LEFT JOIN Accounts a ON a.AccountID = m.CreditGLAccountID
+  LEFT JOIN LATERAL (SELECT sum(v.AppliedAmount) AS Applied FROM VendorCreditApplications v WHERE v.VendorCreditID = m.VendorCreditID AND NOT v.IsDeleted) x ON true
+  WHERE NOT m.IsDeleted
+$$;
+CREATE OR REPLACE VIEW APVendorCreditRow AS SELECT * FROM ap_vendorcreditrows() WHERE false;
+
+-- VendorCreditMemo.Save: "[SaveVendorCreditMemo]" with the credit's values -> NewID.
+CREATE OR REPLACE FUNCTION SaveVendorCreditMemo(VendorCreditID integer, ClientID integer, PayeeType integer, PayeeID integer, Description text,
+  RefNumber text, Amount numeric, PostToGLDate timestamp, PostToGL boolean, EntryDate timestamp, GLExpenseAccount integer, GLDebitAccount integer,
+  GLTransactionID integer, CostCenterID integer, Is1099Item boolean, VoidGLTransactionID integer, IsDeleted boolean, UserID integer)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE id_ integer := $1;
+BEGIN
+  IF coalesce(id_, 0) <= 0 THEN INSERT INTO VendorCreditMemos (ClientID, CreatedBy) VALUES ($2, $18) RETURNING VendorCreditMemos.VendorCreditID INTO id_; END IF;
+  UPDATE VendorCreditMemos m SET ClientID = $2, PayeeType = coalesce($3, 0), PayeeID = coalesce($4, 0), Description = $5, RefNumber = $6,
+    Amount = coalesce($7, 0), PostToGLDate = $8, PostToGL = coalesce($9, false), EntryDate = $10, CreditGLAccountID = coalesce($11, 0),
+    DebitGLAccountID = coalesce($12, 0), GLTransactionID = coalesce($13, 0), CostCenterID = coalesce($14, 0), Is1099Item = coalesce($15, false),
+    VoidGLTransactionID = coalesce($16, 0), IsDeleted = coalesce($17, false)
+  WHERE m.VendorCreditID = id_;
+  RETURN QUERY SELECT id_;
+END $$;
+
+-- VendorCreditApplication.Save: "[SaveVendorCreditApplication]" @VendorCreditItemID, @VendorCreditID,
+-- @InvoiceID, @InvoiceLineItemID, @AppliedAmount, @IsDeleted, @UserID -> NewID.
+CREATE OR REPLACE FUNCTION SaveVendorCreditApplication(VendorCreditItemID integer, VendorCreditID integer, InvoiceID integer, InvoiceLineItemID integer,
+  AppliedAmount numeric, IsDeleted boolean, UserID integer) RETURNS TABLE (NewID integer)
+LANGUAGE plpgsql AS $$
+DECLARE id_ integer := $1;
+BEGIN
+  IF coalesce(id_, 0) <= 0 THEN INSERT INTO VendorCreditApplications (VendorCreditID, CreatedBy) VALUES ($2, $7) RETURNING VendorCreditApplications.VendorCreditItemID INTO id_; END IF;
+  UPDATE VendorCreditApplications v SET VendorCreditID = $2, InvoiceID = coalesce($3, 0), InvoiceLineItemID = coalesce($4, 0),
+    AppliedAmount = coalesce($5, 0), IsDeleted = coalesce($6, false), ModifiedBy = $7, LastModified = LOCALTIMESTAMP
+  WHERE v.VendorCreditItemID = id_;
+  RETURN QUERY SELECT id_;
+END $$;
+
+-- frmVendorCredits: "[LoadAllVendorInvoiceCredits]" @UserID -> every vendor credit.
+CREATE OR REPLACE FUNCTION LoadAllVendorInvoiceCredits(UserID integer) RETURNS SETOF APVendorCreditRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_vendorcreditrows() ORDER BY EntryDate DESC, VendorCreditID DESC $$;
+
+-- frmVendorCredits, invoice entry: "[LoadSpecificVendorInvoiceCredits]" @ClientID, @PayeeID, @PayeeType -> that payee's credits there.
+CREATE OR REPLACE FUNCTION LoadSpecificVendorInvoiceCredits(ClientID integer, PayeeID integer, PayeeType integer) RETURNS SETOF APVendorCreditRow
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ap_vendorcreditrows() r WHERE r.ClientID = $1 AND r.PayeeID = $2 AND r.PayeeType = $3 ORDER BY r.EntryDate, r.VendorCreditID
+$$;
+
+-- InvoiceLineItem.VendorCreditLineItemApplication: "[LoadVendorInvoiceCreditDetail]" @InvoiceLineItemID -> the credit applied to the line.
+CREATE OR REPLACE FUNCTION LoadVendorInvoiceCreditDetail(InvoiceLineItemID integer) RETURNS SETOF VendorCreditApplications
+LANGUAGE sql STABLE AS $$ SELECT v.* FROM VendorCreditApplications v WHERE v.InvoiceLineItemID = $1 AND NOT v.IsDeleted ORDER BY v.VendorCreditItemID $$;
+
+-- A payee that is neither vendor nor homeowner, as the payee lists read it.
+CREATE OR REPLACE FUNCTION ap_otherpayeerows() RETURNS TABLE (PayeeID integer, ClientID integer, ClientName varchar, PayeeName varchar, Name varchar,
+  Address1 varchar, Address2 varchar, City varchar, State varchar, Zip varchar, Country varchar, PayeeType integer)
+LANGUAGE sql STABLE AS $$
+  SELECT o.PayeeID, o.ClientID, c.ClientName, o.PayeeName, o.PayeeName, o.Address1, o.Address2, o.City, o.State, o.Zip, o.Country, 402
+  FROM OtherPayees o LEFT JOIN Clients c ON c.ClientID = o.ClientID WHERE NOT o.IsDeleted
+$$;
+
+-- frmVendors, frmVendorCredits, frmCDVendorClientAccountNumbers: "EXEC LoadAllOtherPayees" -> every other payee.
+CREATE OR REPLACE FUNCTION LoadAllOtherPayees() RETURNS TABLE (PayeeID integer, ClientID integer, ClientName varchar, PayeeName varchar, Name varchar,
+  Address1 varchar, Address2 varchar, City varchar, State varchar, Zip varchar, Country varchar, PayeeType integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_otherpayeerows() ORDER BY PayeeName $$;
+
+-- frmInvoiceEntry, frmVendorCredit: "EXEC LoadOtherPayees <ClientID>, 1" -> the association's other payees (and the shared ones).
+CREATE OR REPLACE FUNCTION LoadOtherPayees(ClientID integer, IncludeShared integer) RETURNS TABLE (PayeeID integer, ClientID integer, ClientName varchar,
+  PayeeName varchar, Name varchar, Address1 varchar, Address2 varchar, City varchar, State varchar, Zip varchar, Country varchar, PayeeType integer)
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ap_otherpayeerows() o WHERE o.ClientID = $1 OR (coalesce($2, 0) <> 0 AND o.ClientID = 0) ORDER BY o.PayeeName
+$$;
+
+-- Payee.Save, 060, 082: "SaveOtherPayee" @PayeeID, @PayeeType, @PayeeName, @ClientID, @Address1, @Address2,
+-- @City, @State, @Zip, @Country, @UserID, @IsDeleted -> NewID.
+CREATE OR REPLACE FUNCTION SaveOtherPayee(PayeeID integer, PayeeType integer, PayeeName text, ClientID integer, Address1 text, Address2 text,
+  City text, State text, Zip text, Country text, UserID integer, IsDeleted boolean) RETURNS TABLE (NewID integer)
+LANGUAGE plpgsql AS $$
+DECLARE id_ integer := $1;
+BEGIN
+  IF coalesce(id_, 0) <= 0 THEN INSERT INTO OtherPayees (ClientID, CreatedBy) VALUES (coalesce($4, 0), $11) RETURNING OtherPayees.PayeeID INTO id_; END IF;
+  UPDATE OtherPayees o SET PayeeName = $3, ClientID = coalesce($4, 0), Address1 = $5, Address2 = $6, City = $7, State = $8, Zip = $9, Country = $10,
+    IsDeleted = coalesce($12, false) WHERE o.PayeeID = id_;
+  RETURN QUERY SELECT id_;
+END $$;
+
+-- frmInvoiceEntry: "EXEC [LoadAPHomeowners] <ClientID>" -> the association's homeowner accounts as payees.
+CREATE OR REPLACE FUNCTION LoadAPHomeowners(ClientID integer) RETURNS TABLE (UnitAccountID integer, PayeeID integer, PayeeName varchar, AccountNumber varchar,
+  Address1 varchar, UnitNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT ua.UnitAccountID, ua.UnitAccountID, ap_payeename(13, ua.UnitAccountID), ua.AccountNumber, u.Address1, u.UnitNumber::varchar
+  FROM UnitAccounts ua JOIN Units u ON u.UnitID = ua.UnitID WHERE ua.ClientID = $1 ORDER BY ua.AccountNumber
+$$;
+
+-- ===== Memorized and recurring invoices =====
+
+-- frmRecurringInvoices, frmMemorizedInvoices: "EXEC LoadAllRecurringInvoices '<criteria>'": the caller hands
+-- the filter as SQL text (" AND (i.ClientID = 1 OR ...)", categories, last used, schedule), which runs
+-- against the recurring invoices i; T-SQL's ISNULL and dbo. in it are read as PostgreSQL's.
+CREATE OR REPLACE FUNCTION LoadAllRecurringInvoices(Criteria text) RETURNS TABLE (InvoiceID integer, ClientID integer, ClientName varchar,
+  IsRentalClient boolean, PayeeType integer, PayeeID integer, PayeeTypeName text, Payee varchar, RecurringDescription varchar, CategoryID integer,
+  Category varchar, InvoiceTotal numeric, InvoiceDate timestamp, SchFrequency integer, SchStartDate timestamp, SchEndType integer, SchEndDate timestamp)
+LANGUAGE plpgsql STABLE AS $$
+BEGIN
+  RETURN QUERY EXECUTE
+    'SELECT i.InvoiceID, i.ClientID, c.ClientName, false, i.PayeeType, i.PayeeID,
+       CASE i.PayeeType WHEN 14 THEN ''Vendor'' WHEN 402 THEN ''Other Payee'' WHEN 13 THEN ''Homeowner'' ELSE ''Employee'' END,
+       ap_payeename(i.PayeeType, i.PayeeID), i.RecurringDescription, i.RecInvCategoryID, rc.Category, i.Amount, i.InvoiceDate,
+       i.SchFrequency, i.SchStartDate, i.SchEndType, i.SchEndDate
+     FROM Invoices i LEFT JOIN Clients c ON c.ClientID = i.ClientID LEFT JOIN RecurringInvoiceCategories rc ON rc.CategoryID = i.RecInvCategoryID
+     WHERE i.Recurring AND NOT i.IsDeleted AND NOT i.Voided '
+    || replace(replace(coalesce($1, ''), 'ISNULL(', 'coalesce('), 'dbo.', '')
+    || ' ORDER BY c.ClientName, i.RecurringDescription';
+END $$;
+
+-- frmMemorizedInvoices: "EXEC GetRecurringInvoicesByUser <UserID>" -> the memorized invoices (as invoices).
+CREATE OR REPLACE FUNCTION GetRecurringInvoicesByUser(UserID integer) RETURNS SETOF APInvoiceRow
+LANGUAGE sql STABLE AS $$ SELECT r.* FROM ap_invoicerows(NULL) r WHERE r.Recurring AND NOT r.Voided ORDER BY r.ClientName, r.RecurringDescription $$;
+
+-- frmInvoiceEntry (memorized invoice picker): "EXEC FindRecurringInvoices <ClientID>, <PayeeType>, <PayeeID>".
+CREATE OR REPLACE FUNCTION FindRecurringInvoices(ClientID integer, PayeeType integer, PayeeID integer) RETURNS SETOF APInvoiceRow
+LANGUAGE sql STABLE AS $$
+  SELECT r.* FROM ap_invoicerows(NULL) r WHERE r.Recurring AND NOT r.Voided AND r.ClientID = $1 AND r.PayeeType = $2 AND r.PayeeID = $3
+  ORDER BY r.RecurringDescription
+$$;
+
+-- 060: "GetRecurringInvoices" @ClientID -> the association's memorized invoices.
+CREATE OR REPLACE FUNCTION GetRecurringInvoices(ClientID integer) RETURNS SETOF APInvoiceRow
+LANGUAGE sql STABLE AS $$ SELECT r.* FROM ap_invoicerows(NULL) r WHERE r.Recurring AND NOT r.Voided AND (coalesce($1, 0) = 0 OR r.ClientID = $1) $$;
+
+-- 060: "[GetRecurrenceByInvoiceID]" @InvoiceID -> the invoice's schedule.
+CREATE OR REPLACE FUNCTION GetRecurrenceByInvoiceID(InvoiceID integer) RETURNS TABLE (InvoiceID integer, Recurring boolean, UsePrevAmounts boolean,
+  RecInvCategoryID integer, SchFrequency integer, SchStartDate timestamp, SchEndType integer, SchEndDate timestamp, RecurringDescription varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT i.InvoiceID, i.Recurring, i.UsePrevAmounts, i.RecInvCategoryID, i.SchFrequency, i.SchStartDate, i.SchEndType, i.SchEndDate, i.RecurringDescription
+  FROM Invoices i WHERE i.InvoiceID = $1
+$$;
+
+-- 060 SaveRecurrenceCategory: "[SaveRecurrenceCategory]" @out_CategoryID (in/out), @in_CategoryName -> out_CategoryID.
+CREATE OR REPLACE FUNCTION SaveRecurrenceCategory(CategoryID integer, CategoryName text) RETURNS TABLE (out_CategoryID integer)
+LANGUAGE plpgsql AS $$
+DECLARE id_ integer := $1;
+BEGIN
+  IF coalesce(id_, 0) <= 0 THEN
+    INSERT INTO RecurringInvoiceCategories (Category) VALUES ($2) RETURNING RecurringInvoiceCategories.CategoryID INTO id_;
+  ELSE
+    UPDATE RecurringInvoiceCategories c SET Category = $2 WHERE c.CategoryID = id_;
+  END IF;
+  RETURN QUERY SELECT id_;
+END $$;
+
+-- 060 SaveRecurrence (frmMemorizedInvoices): "[SaveRecurrence]" name, category, invoice, frequency, start, end,
+-- use amounts, auto pay, deleted, user, @out_RecurrenceID (in/out) -> out_RecurrenceID.
+CREATE OR REPLACE FUNCTION SaveRecurrence(RecurrenceName text, CategoryID integer, InvoiceID integer, Frequency integer, StartDate timestamp,
+  EndDate timestamp, UseAmounts boolean, AutoPay boolean, IsDeleted boolean, UserID integer, RecurrenceID integer) RETURNS TABLE (out_RecurrenceID integer)
+LANGUAGE plpgsql AS $$
+DECLARE id_ integer := $11;
+BEGIN
+  IF coalesce(id_, 0) <= 0 THEN INSERT INTO Recurrence (CreatedBy) VALUES ($10) RETURNING Recurrence.RecurrenceID INTO id_; END IF;
+  UPDATE Recurrence r SET RecurrenceName = $1, CategoryID = coalesce($2, 0), InvoiceID = coalesce($3, 0), Frequency = coalesce($4, 0), StartDate = $5,
+    EndDate = $6, UseAmounts = coalesce($7, false), AutoPay = coalesce($8, false), IsDeleted = coalesce($9, false), ModifiedBy = $10, LastModified = LOCALTIMESTAMP
+  WHERE r.RecurrenceID = id_;
+  UPDATE Invoices i SET Recurring = NOT coalesce($9, false), RecurringDescription = $1, RecInvCategoryID = coalesce($2, 0), SchFrequency = coalesce($4, 0),
+    SchStartDate = $5, SchEndDate = $6, UsePrevAmounts = coalesce($7, false)
+  WHERE i.InvoiceID = $3;
+  RETURN QUERY SELECT id_;
+END $$;
+
+-- 060 SaveInvoiceRecurrence: @out_InvoiceRecurrenceID, @in_RecurrenceID, @in_InvoiceID, @in_AutoPaid, @in_IsDeleted,
+-- @in_UserID: links an invoice made from a memorized one -> out_InvoiceRecurrenceID.
+CREATE OR REPLACE FUNCTION SaveInvoiceRecurrence(RecurrenceID integer, InvoiceID integer, AutoPaid boolean, IsDeleted boolean, UserID integer)
+RETURNS TABLE (out_InvoiceRecurrenceID integer)
+LANGUAGE sql AS $$
+  INSERT INTO InvoiceRecurrence (RecurrenceID, InvoiceID, AutoPaid, IsDeleted, CreatedBy) VALUES ($1, $2, coalesce($3, false), coalesce($4, false), $5)
+  RETURNING InvoiceRecurrenceID
+$$;
+
+-- ===== The invoice viewer, the entry form's lists, check printing =====
+
+-- frmInvoiceViewer: the invoices with the viewer's extra columns (status, creator, insurance hold).
+DROP VIEW IF EXISTS APInvoiceViewerRow CASCADE;
+CREATE VIEW APInvoiceViewerRow AS
+  SELECT r.*, r.Amount AS InvoiceAmount, r.PaymentTypeID AS PaymentType, ''::text AS Status, ''::text AS StatusString, false AS Selected,
+    trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')) AS CreatedByName,
+    CASE WHEN r.BoardApproved THEN 1 ELSE 0 END AS BoardApproval, CASE WHEN r.MgrApproved THEN 1 ELSE 0 END AS MgrApproval,
+    coalesce(v.InsuranceExempt, false) AS InsuranceExempt, vi.InsuranceID, vi.ExpirationDate, coalesce(vi.HoldPaymentsOnExpiration, false) AS HoldPaymentsOnExpiration,
+    (coalesce(vi.HoldPaymentsOnExpiration, false) AND vi.ExpirationDate < LOCALTIMESTAMP AND NOT coalesce(v.InsuranceExempt, false)) AS InsurancePaymentHold,
+    coalesce((SELECT sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END) FROM GeneralLedger g WHERE g.AccountID = r.PaymentGLAccountID AND NOT g.IsDeleted), 0) AS BankBalance
+  FROM ap_invoicerows(NULL) r
+  LEFT JOIN Invoices i ON i.InvoiceID = r.InvoiceID LEFT JOIN Employees e ON e.EmployeeID = i.CreatedBy
+  LEFT JOIN Vendors v ON r.PayeeType = 14 AND v.VendorID = r.PayeeID
+  LEFT JOIN LATERAL (SELECT x.InsuranceID, x.ExpirationDate, x.HoldPaymentsOnExpiration FROM VendorInsurance x
+                     WHERE r.PayeeType = 14 AND x.VendorID = r.PayeeID AND NOT x.IsDeleted ORDER BY x.ExpirationDate DESC LIMIT 1) vi ON true;
+
+-- frmInvoiceViewer: "EXEC LoadReadyToPayInvoicesByUser2 <type>, <id>, <filter>, <date>, <by type>, <types>, <UserID>[, <since days>]"
+-- (type 1 with id: one association; else all; filter 15/16/17: awaiting AP, manager, board approval).
+CREATE OR REPLACE FUNCTION LoadReadyToPayInvoicesByUser2(RefType integer, RefID integer, Filter integer, InvDate timestamp, FilterByType integer,
+  FilterTypes text, UserID integer, SinceDays integer DEFAULT 0) RETURNS SETOF APInvoiceViewerRow
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM APInvoiceViewerRow r
+  WHERE NOT r.Voided AND (coalesce($2, 0) = 0 OR $1 <> 1 OR r.ClientID = $2)
+    AND (coalesce($3, 0) NOT IN (15, 16, 17) OR ($3 = 15 AND NOT r.APApproved) OR ($3 = 16 AND NOT r.MgrApproved) OR ($3 = 17 AND NOT r.BoardApproved))
+    AND (coalesce($8, 0) = 0 OR r.InvoiceDate >= LOCALTIMESTAMP - make_interval(days => $8))
+  ORDER BY r.ClientName, r.DueDate, r.InvoiceID
+$$;
+
+-- frmInvoiceViewer: "EXEC [DIAG_GetPaidInvoiceThatArentGLPosted]" / "...ByDate" @BaseDate -> paid invoices not posted to the GL.
+CREATE OR REPLACE FUNCTION DIAG_GetPaidInvoiceThatArentGLPosted() RETURNS SETOF APInvoiceRow
+LANGUAGE sql STABLE AS $$
+  SELECT r.* FROM ap_invoicerows(NULL) r WHERE NOT r.APPosted AND r.APBasis = 1 AND NOT r.Voided
+    AND EXISTS (SELECT 1 FROM LinkInvoiceToPayment k JOIN Payments p ON p.PaymentID = k.PaymentID WHERE k.InvoiceID = r.InvoiceID AND NOT k.IsDeleted AND NOT p.Voided)
+$$;
+CREATE OR REPLACE FUNCTION DIAG_GetPaidInvoiceThatArentGLPostedByDate(BaseDate timestamp) RETURNS SETOF APInvoiceRow
+LANGUAGE sql STABLE AS $$ SELECT r.* FROM DIAG_GetPaidInvoiceThatArentGLPosted() r WHERE r.InvoiceDate >= $1 $$;
+
+-- frmInvoiceViewer: "[GetInvoiceAmount]" @InvoiceID -> Amount and RemainingBalance.
+CREATE OR REPLACE FUNCTION GetInvoiceAmount(InvoiceID integer) RETURNS TABLE (Amount numeric, RemainingBalance numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT i.Amount, i.Amount - coalesce((SELECT sum(ap.Amount) FROM AppliedPaymentsAP ap JOIN Payments p ON p.PaymentID = ap.PaymentID
+                                        WHERE ap.InvoiceID = i.InvoiceID AND NOT ap.IsDeleted AND NOT p.Voided), 0)
+  FROM Invoices i WHERE i.InvoiceID = $1
+$$;
+
+-- frmInvoiceViewer: "EXEC InvoiceIsOKToPay <InvoiceID>" -> true when it can not be paid (voided, on hold or already paid).
+CREATE OR REPLACE FUNCTION InvoiceIsOKToPay(InvoiceID integer) RETURNS TABLE (Invalid boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT i.Voided OR i.OnHold OR (SELECT s.PaymentStatus FROM GetInvoicePaymentStatus(i.InvoiceID) s) >= 2 FROM Invoices i WHERE i.InvoiceID = $1
+$$;
+
+-- frmInvoiceViewer, 040, 004, frmReconciliation...: "EXEC GetAccountBalance <ClientID>, <AccountID>" -> the GL balance.
+CREATE OR REPLACE FUNCTION GetAccountBalance(ClientID integer, AccountID integer) RETURNS TABLE (Balance numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END), 0) FROM GeneralLedger g
+  WHERE g.AccountID = $2 AND (coalesce($1, 0) = 0 OR g.ClientID = $1) AND NOT g.IsDeleted
+$$;
+
+-- The association's GL accounts as the invoice entry lists read them (Budgeted: a budget line exists).
+CREATE OR REPLACE FUNCTION ap_glaccounts(ClientID integer, Kind integer) RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar,
+  AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.ClientID, a.AccountNumber, a.AccountName, a.AccountNumber || ' - ' || a.AccountName, a.AccountTypeID, false, a.IsBankLink, a.BankID
+  FROM Accounts a JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+  WHERE a.ClientID = $1 AND NOT a.IsDeleted AND NOT a.Inactive
+    AND ($2 = 0 OR ($2 = 1 AND t.AccountType ILIKE '%expense%') OR ($2 = 2 AND t.AccountType ILIKE '%income%') OR ($2 = 3 AND a.IsBankLink))
+  ORDER BY a.AccountNumber
+$$;
+
+-- frmInvoiceEntry, frmVendorCredit, frmReclassExpense: "EXEC LoadAllGLAccounts <ClientID>" / LoadExpenseGLAccounts / LoadIncomeGLAccounts.
+CREATE OR REPLACE FUNCTION LoadAllGLAccounts(ClientID integer) RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar,
+  AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_glaccounts($1, 0) $$;
+CREATE OR REPLACE FUNCTION LoadExpenseGLAccounts(ClientID integer) RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar,
+  AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_glaccounts($1, 1) $$;
+CREATE OR REPLACE FUNCTION LoadIncomeGLAccounts(ClientID integer) RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar,
+  AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_glaccounts($1, 2) $$;
+
+-- Alerts, frmReconciliation, frmPostingCode, frmVendorCredit...: "EXEC LoadChartOfAccountsShort <ClientID>".
+CREATE OR REPLACE FUNCTION LoadChartOfAccountsShort(ClientID integer) RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar,
+  AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_glaccounts($1, 0) $$;
+
+-- frmPaymentViewer: "EXEC LoadClientPaymentAccounts <ClientID>" -> the bank accounts payments come from.
+CREATE OR REPLACE FUNCTION LoadClientPaymentAccounts(ClientID integer) RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar,
+  AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_glaccounts($1, 3) $$;
+
+-- frmInvoiceEntry: "EXEC [LoadInvoicePaymentGLAccountsAI] <ClientID>, 1" -> the bank accounts an invoice is paid from.
+CREATE OR REPLACE FUNCTION LoadInvoicePaymentGLAccountsAI(ClientID integer, Active integer) RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar,
+  AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_glaccounts($1, 3) $$;
+
+-- frmAPPaymentAccounts: "[LoadAllPaymentGLAccounts]" @DivParentID -> every association's bank accounts.
+CREATE OR REPLACE FUNCTION LoadAllPaymentGLAccounts(DivParentID integer) RETURNS TABLE (ClientID integer, ClientName varchar, AccountID integer,
+  AccountNumber varchar, AccountName varchar, DisplayName text)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName, a.AccountID, a.AccountNumber, a.AccountName, a.AccountNumber || ' - ' || a.AccountName
+  FROM Accounts a JOIN Clients c ON c.ClientID = a.ClientID WHERE a.IsBankLink AND NOT a.IsDeleted ORDER BY c.ClientName, a.AccountNumber
+$$;
+
+-- frmAPPaymentAccounts: "[LoadDefaultAPAccounts]" -> each association's default payment (last payment) account.
+CREATE OR REPLACE FUNCTION LoadDefaultAPAccounts() RETURNS TABLE (ClientID integer, ClientName varchar, AccountID integer)
+LANGUAGE sql STABLE AS $$ SELECT c.ClientID, c.ClientName, c.LastPaymentGLAccountID FROM Clients c ORDER BY c.ClientName $$;
+
+-- frmAPPaymentAccounts: "EXEC [SaveDefaultAPAccount] <ClientID>, <AccountID>".
+CREATE OR REPLACE FUNCTION SaveDefaultAPAccount(ClientID integer, AccountID integer) RETURNS void
+LANGUAGE sql AS $$ UPDATE Clients SET LastPaymentGLAccountID = coalesce($2, 0) WHERE Clients.ClientID = $1 $$;
+
+-- frmInvoiceEntry, Budgeting, Employee: "EXEC LoadAssignedCostCenters <ClientID>, <EmployeeID>" -> the cost
+-- centers the employee is assigned to there (all when the employee is not assigned by cost center).
+CREATE OR REPLACE FUNCTION LoadAssignedCostCenters(ClientID integer, EmployeeID integer) RETURNS TABLE (CostCenterID integer, CostCenterNumber integer,
+  CostCenterName varchar, AssignByCostCenters boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT cc.CostCenterID, cc.CostCenterNumber, cc.CostCenterName, coalesce(e.AssignByCostCenters, false)
+  FROM CostCenters cc LEFT JOIN Employees e ON e.EmployeeID = $2
+  WHERE cc.ClientID = $1 AND NOT cc.IsDeleted
+    AND (NOT coalesce(e.AssignByCostCenters, false) OR EXISTS (SELECT 1 FROM LinkUserToCostCenter l WHERE l.CostCenterID = cc.CostCenterID AND l.EmployeeID = $2))
+  ORDER BY cc.CostCenterNumber
+$$;
+
+-- frmInvoiceEntry: "EXEC LoadVendorCodeClientLinks <VendorID>, <ClientID>" -> the vendor's account number there.
+CREATE OR REPLACE FUNCTION LoadVendorCodeClientLinks(VendorID integer, ClientID integer) RETURNS TABLE (VendorCodeID integer, VendorID integer,
+  ClientID integer, VendorCode varchar, AccountNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.VendorAssignmentID, a.VendorID, a.RefID, v.VendorCode, a.AccountNumber FROM VendorAssignments a JOIN Vendors v ON v.VendorID = a.VendorID
+  WHERE a.VendorID = $1 AND a.RefType = 1 AND a.RefID = $2
+$$;
+
+-- frmInvoiceEntry (rental remittance): "EXEC [LoadRentalAPPostingCodes] <ClientID>" -> the charge posting codes.
+CREATE OR REPLACE FUNCTION LoadRentalAPPostingCodes(ClientID integer) RETURNS SETOF PostingCodes
+LANGUAGE sql STABLE AS $$ SELECT p.* FROM PostingCodes p WHERE p.ClientID = $1 AND p.Type = 0 AND NOT p.IsDeleted ORDER BY p.PostingCode $$;
+
+-- frmInvoiceEntry (rental remittance): "EXEC [LoadRentalOwnersForAP] <ClientID>" -> the owners' accounts and their units.
+CREATE OR REPLACE FUNCTION LoadRentalOwnersForAP(ClientID integer) RETURNS TABLE (UnitAccountID integer, UnitID integer, AccountNumber varchar,
+  OwnerName varchar, Address1 varchar, UnitNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT ua.UnitAccountID, ua.UnitID, ua.AccountNumber, ap_payeename(13, ua.UnitAccountID), u.Address1, u.UnitNumber::varchar
+  FROM UnitAccounts ua JOIN Units u ON u.UnitID = ua.UnitID WHERE ua.ClientID = $1 ORDER BY ua.AccountNumber
+$$;
+
+-- Check printing, 082: "EXEC LoadClient <ClientID>" -> the association.
+CREATE OR REPLACE FUNCTION LoadClient(ClientID integer) RETURNS SETOF Clients
+LANGUAGE sql STABLE AS $$ SELECT c.* FROM Clients c WHERE c.ClientID = $1 $$;
+
+-- frmInvoiceEntry, 060: "EXEC GetEmailAddressesFromID <id>, <type>" -> EmailAddress of a vendor, contact or employee.
+CREATE OR REPLACE FUNCTION GetEmailAddressesFromID(ID integer, Type integer) RETURNS TABLE (EmailAddress varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT v.Email FROM Vendors v WHERE $2 = 14 AND v.VendorID = $1 AND coalesce(v.Email, '') <> ''
+  UNION ALL SELECT e.Email FROM Employees e WHERE $2 = 10 AND e.EmployeeID = $1 AND coalesce(e.Email, '') <> ''
+  UNION ALL SELECT c.Email1 FROM Contacts c WHERE $2 NOT IN (10, 14) AND c.ContactID = $1 AND coalesce(c.Email1, '') <> ''
+$$;
+
+-- Check printing: "EXEC GetSigners <ClientID>, <AccountID>, <amount>" -> who signs (the association's signers).
+CREATE OR REPLACE FUNCTION GetSigners(ClientID integer, AccountID integer, Amount numeric) RETURNS TABLE (FirstSignerID integer, FirstSignerType integer,
+  SecondSignerID integer, SecondSignerType integer)
+LANGUAGE sql STABLE AS $$
+  SELECT s.FirstSignerID, 10, CASE WHEN a.ThresholdAmount > 0 AND $3 >= a.ThresholdAmount THEN s.SecondSignerID ELSE 0 END, 10
+  FROM CDSettings s LEFT JOIN Accounts a ON a.AccountID = $2 ORDER BY s.CDSettingID LIMIT 1
+$$;
+
+-- Check printing, frmCentralDisbursingSettings: "[LoadSigners]" @ClientID -> the people who may sign (employees).
+CREATE OR REPLACE FUNCTION LoadSigners(ClientID integer) RETURNS TABLE (SignerID integer, SignerType integer, Signer text, UnitNumber varchar,
+  Address1 varchar, Address2 varchar, City varchar, State varchar, Zip varchar, Country varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT e.EmployeeID, 10, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')), NULL::varchar, NULL::varchar, NULL::varchar,
+    NULL::varchar, NULL::varchar, NULL::varchar, NULL::varchar
+  FROM Employees e WHERE NOT e.IsDeleted ORDER BY e.LastName, e.FirstName
+$$;
+
+-- Check printing: "EXEC CreatePaymentImage <void 0|1>, <PaymentID>, <page>" records the printed page.
+CREATE OR REPLACE FUNCTION CreatePaymentImage(IsVoid integer, PaymentID integer, PageNumber integer) RETURNS TABLE (PaymentImageID integer)
+LANGUAGE sql AS $$ INSERT INTO PaymentImages (PaymentID, PageNumber, IsVoid) VALUES ($2, $3, coalesce($1, 0) <> 0) RETURNING PaymentImageID $$;
+
+-- Payment viewer, frmViewPayment, 060: "EXEC GetCheckImages <PaymentID>" -> the payment's page images.
+CREATE OR REPLACE FUNCTION GetCheckImages(PaymentID integer) RETURNS SETOF PaymentImages
+LANGUAGE sql STABLE AS $$ SELECT i.* FROM PaymentImages i WHERE i.PaymentID = $1 ORDER BY i.PageNumber, i.PaymentImageID $$;
+
+-- frmPaymentViewerDetails, frmGLViewer: "EXEC GetPaymentArgsFromGLTransactionID <id>" -> BankAccountNumber, CheckNumber, Amount.
+CREATE OR REPLACE FUNCTION GetPaymentArgsFromGLTransactionID(GLTransactionID integer) RETURNS TABLE (PaymentID integer, BankAccountNumber varchar,
+  CheckNumber varchar, Amount numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT p.PaymentID, a.BankAccountNumber, p.CheckNumber::varchar, p.Amount FROM Payments p LEFT JOIN Accounts a ON a.AccountID = p.PaymentGLAccountID
+  WHERE p.GLTransactionID = $1 AND NOT p.IsDeleted
+$$;
+
+-- frmPaymentViewerDetails, frmViewPayment: "ELMENIA_GetPaymentInfo" @PaymentID -> the bank's record of the payment.
+CREATE OR REPLACE FUNCTION ELMENIA_GetPaymentInfo(PaymentID integer) RETURNS TABLE (BankAccountNumber varchar, CheckNumber varchar, PostedDate timestamp,
+  TransactionAmount numeric, TraceNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.BankAccountNumber, p.CheckNumber::varchar, p.PaymentDate, p.Amount, NULL::varchar
+  FROM Payments p LEFT JOIN Accounts a ON a.AccountID = p.PaymentGLAccountID WHERE p.PaymentID = $1
+$$;
+
+-- frmPaymentViewer, frmCDPaymentViewer: "EXEC LoadPaymentsForXML '<PaymentIDs>'" -> those payments (a comma list).
+CREATE OR REPLACE FUNCTION LoadPaymentsForXML(PaymentIDs text) RETURNS SETOF APPaymentRow
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ap_paymentrows(NULL, NULL) p WHERE p.PaymentID::text = ANY (string_to_array(replace(coalesce($1, ''), ' ', ''), ','))
+$$;
+
+-- Payment.Void, Invoice.Void: "EXEC WriteLog <RefType>, <RefID>, <action>, <UserID>, <description>".
+CREATE OR REPLACE FUNCTION WriteLog(RefType integer, RefID integer, Action text, UserID integer, Description text) RETURNS void
+LANGUAGE sql AS $$ INSERT INTO APLog (RefType, RefID, Action, UserID, Description) VALUES ($1, $2, $3, $4, $5) $$;
+
+-- frmNote, frmVendorNotes: "EXEC LoadNoteCategories <NoteType>" / "EXEC SaveNoteCategory <NoteType>, <name>".
+CREATE OR REPLACE FUNCTION LoadNoteCategories(NoteType integer) RETURNS TABLE (CategoryID integer, CategoryName varchar)
+LANGUAGE sql STABLE AS $$ SELECT c.CategoryID, c.CategoryName FROM NoteCategories c WHERE c.NoteType = $1 AND NOT c.IsDeleted ORDER BY c.CategoryName $$;
+CREATE OR REPLACE FUNCTION SaveNoteCategory(NoteType integer, CategoryName text) RETURNS TABLE (NewID integer)
+LANGUAGE sql AS $$ INSERT INTO NoteCategories (NoteType, CategoryName) VALUES ($1, $2) RETURNING CategoryID $$;
+
+-- EllelorIntegration: "EXEC [GetNextEllelorAcctNum] <VendorID>" -> the next account number for the vendor.
+CREATE OR REPLACE FUNCTION GetNextEllelorAcctNum(VendorID integer) RETURNS TABLE (AcctNum integer)
+LANGUAGE sql STABLE AS $$ SELECT (count(*) + 1)::integer FROM VendorAssignments a WHERE a.VendorID = $1 $$;
+
+-- frmPosPayBatches: "EXEC LoadPositivePayBatches" -> the positive pay batches (payments grouped by batch).
+CREATE OR REPLACE FUNCTION LoadPositivePayBatches() RETURNS TABLE (BatchID integer, PaymentCount integer, Amount numeric, FirstPaymentDate timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT p.PositivePayBatchID, count(*)::integer, sum(p.Amount), min(p.PaymentDate) FROM Payments p
+  WHERE p.PositivePayBatchID > 0 AND NOT p.IsDeleted GROUP BY p.PositivePayBatchID ORDER BY 1 DESC
+$$;
+
+-- FrmManageInsuranceTypes: "[SaveInsuranceType]" @ID, @Name -> the type's ID; "RemoveInsuranceType" @DelID, @NewID
+-- moves the policies of one type to another and drops it.
+CREATE OR REPLACE FUNCTION SaveInsuranceType(ID integer, Name text) RETURNS TABLE (NewID integer)
+LANGUAGE plpgsql AS $$
+DECLARE id_ integer := $1;
+BEGIN
+  IF coalesce(id_, 0) <= 0 THEN INSERT INTO InsuranceTypes (InsuranceType) VALUES ($2) RETURNING InsuranceTypeID INTO id_;
+  ELSE UPDATE InsuranceTypes SET InsuranceType = $2 WHERE InsuranceTypeID = id_; END IF;
+  RETURN QUERY SELECT id_;
+END $$;
+CREATE OR REPLACE FUNCTION RemoveInsuranceType(DelID integer, NewID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE VendorInsurance SET Type = coalesce($2, 0) WHERE Type = $1;
+  UPDATE InsuranceTypes SET IsDeleted = true WHERE InsuranceTypeID = $1;
+$$;
+
+-- frmVendors: "[UpgradePayeeToVendor]" @VendorID, @PayeeID, @UserID: the other payee's invoices and payments move to the vendor.
+CREATE OR REPLACE FUNCTION UpgradePayeeToVendor(VendorID integer, PayeeID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Invoices SET PayeeType = 14, PayeeID = $1 WHERE PayeeType = 402 AND Invoices.PayeeID = $2;
+  UPDATE Payments SET PayeeType = 14, PayeeID = $1 WHERE PayeeType = 402 AND Payments.PayeeID = $2;
+  UPDATE OtherPayees SET IsDeleted = true WHERE OtherPayees.PayeeID = $2;
+$$;
+
+-- Payment (rental remittance): "[SaveRentalTransactionLink]" @ARTransactionID, @InvoiceID, @LineItemID.
+CREATE OR REPLACE FUNCTION SaveRentalTransactionLink(ARTransactionID integer, InvoiceID integer, LineItemID integer) RETURNS void
+LANGUAGE sql AS $$ UPDATE ARTransactions SET RefundInvoiceID = $2 WHERE ARTransactions.ARTransactionID = $1 $$;
+
+-- Payment (rental remittance): "[GetRentalAPChargeItemInfo]" @ClientID, @UnitAccountID, @UnitID, @PostingCodeID -> the charge's accounts.
+CREATE OR REPLACE FUNCTION GetRentalAPChargeItemInfo(ClientID integer, UnitAccountID integer, UnitID integer, PostingCodeID integer) RETURNS TABLE (
+  PostingCodeID integer, TAcctID integer, DebitGLAcctID integer, CreditGLAcctID integer, CostCenterID integer, Description varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT p.PostingCodeID, coalesce((SELECT l.TAcctID FROM LinkClientToTransactionAccount l WHERE l.ClientID = $1 AND l.IsDefault LIMIT 1), 0),
+    p.DebitGLAcctID, p.CreditGLAcctID, p.CostCenterID, p.LineItemDescription
+  FROM PostingCodes p WHERE p.PostingCodeID = $4
+$$;
+
+-- Payment: "[MCB_GetPaymentTransactionInfo]" @InvoiceID -> the transaction account and cost center of the invoice's line.
+CREATE OR REPLACE FUNCTION MCB_GetPaymentTransactionInfo(InvoiceID integer) RETURNS TABLE (TAcctID integer, ILICostCenterID integer, PostingCodeID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT 0, l.CostCenterID, l.PostingCodeID FROM InvoiceLineItems l WHERE l.InvoiceID = $1 AND NOT l.IsDeleted ORDER BY l.LineItemID LIMIT 1
+$$;
+
+-- frmViewMCInvoices: "EXEC LoadMCInvoices <ProblemID>, <ClientID>" -> the association's invoices from the maintenance company.
+CREATE OR REPLACE FUNCTION LoadMCInvoices(ProblemID integer, ClientID integer) RETURNS SETOF APInvoiceRow
+LANGUAGE sql STABLE AS $$ SELECT r.* FROM ap_invoicerows(NULL) r WHERE r.ClientID = $2 AND NOT r.Voided ORDER BY r.InvoiceDate DESC $$;
+
+-- frmRemitFundsForRentalOwners: "[LoadRentalGroupRemittanceItemsByDate]" @ClientID, @GroupID, @EndDate -> the
+-- owners' balances to remit (what their accounts hold up to the date).
+CREATE OR REPLACE FUNCTION LoadRentalGroupRemittanceItemsByDate(ClientID integer, GroupID integer, EndDate timestamp) RETURNS TABLE (UnitAccountID integer,
+  UnitID integer, AccountNumber varchar, OwnerName varchar, Amount numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT ua.UnitAccountID, ua.UnitID, ua.AccountNumber, ap_payeename(13, ua.UnitAccountID), coalesce(sum(a.Amount), 0)
+  FROM UnitAccounts ua LEFT JOIN ARTransactions a ON a.UnitAccountID = ua.UnitAccountID AND a.PostingDate <= $3 AND NOT a.IsDeleted
+  WHERE ua.ClientID = $1 AND (coalesce($2, 0) = 0 OR ua.GroupID = $2)
+  GROUP BY ua.UnitAccountID, ua.UnitID, ua.AccountNumber ORDER BY ua.AccountNumber
+$$;
+
+-- frmSelectInvoicesOptions (vendor report): "LoadVendorPaymentAndInvoiceReport2" @PayeeType, @PayeeID, @Clients,
+-- @DateRange, @OrderBy, @ShowLineItemDetail, @UserID -> the payee's invoices (the text filters are the caller's display options).
+CREATE OR REPLACE FUNCTION LoadVendorPaymentAndInvoiceReport2(PayeeType integer, PayeeID integer, Clients text, DateRange text, OrderBy text,
+  ShowLineItemDetail boolean, UserID integer) RETURNS SETOF APInvoiceRow
+LANGUAGE sql STABLE AS $$
+  SELECT r.* FROM ap_invoicerows(NULL) r WHERE r.PayeeType = $1 AND (coalesce($2, 0) = 0 OR r.PayeeID = $2) ORDER BY r.PayeeName, r.InvoiceDate
+$$;
+
+-- ===== Central disbursing =====
+
+-- CDSettings.Load: "EXEC [LoadCDSettings]" -> the disbursing company's check settings.
+CREATE OR REPLACE FUNCTION LoadCDSettings() RETURNS SETOF CDSettings
+LANGUAGE sql STABLE AS $$ SELECT s.* FROM CDSettings s ORDER BY s.CDSettingID LIMIT 1 $$;
+
+-- CDSettings.Save: "[SaveCDSettings]" @Address1, @Address2, @City, @State, @Zip, @Checkname, @Country,
+-- @UseDefaultCheckLayout, @CheckLayoutID, @TaxIDNumber, @StateTaxID, @PhoneNumber, @FirstSignerID, @SecondSignerID, @UserID.
+CREATE OR REPLACE FUNCTION SaveCDSettings(Address1 text, Address2 text, City text, State text, Zip text, CheckName text, Country text,
+  UseDefaultCheckLayout boolean, CheckLayoutID integer, TaxIDNumber text, StateTaxID text, PhoneNumber text, FirstSignerID integer,
+  SecondSignerID integer, UserID integer) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF NOT EXISTS (SELECT 1 FROM CDSettings) THEN INSERT INTO CDSettings DEFAULT VALUES; END IF;
+  UPDATE CDSettings SET Address1 = $1, Address2 = $2, City = $3, State = $4, Zip = $5, CheckName = $6, Country = $7,
+    UseDefaultCheckSettings = coalesce($8, true), CheckSettingID = coalesce($9, 0), TaxIDNumber = $10, StateTaxID = $11, PhoneNumber = $12,
+    FirstSignerID = coalesce($13, 0), SecondSignerID = coalesce($14, 0), ModifiedBy = $15;
+END $$;
+
+-- frmCentralDisbursing: "EXEC [LoadCDChartOfAccounts]" -> the management company's own accounts (ClientID 0) with
+-- their type, sign and balance (sysID: the account's ID).
+CREATE OR REPLACE FUNCTION LoadCDChartOfAccounts() RETURNS TABLE (AccountID integer, sysID integer, ClientID integer, AccountNumber varchar,
+  AccountName varchar, AccountTypeID integer, AccountType varchar, DebitPositive boolean, IsBankLink boolean, BankID integer, BankAccountNumber varchar,
+  Balance numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.AccountID, a.ClientID, a.AccountNumber, a.AccountName, a.AccountTypeID, t.AccountType, coalesce(t.DebitPositive, true),
+    a.IsBankLink, a.BankID, a.BankAccountNumber,
+    coalesce((SELECT sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END) FROM GeneralLedger g WHERE g.AccountID = a.AccountID AND NOT g.IsDeleted), 0)
+  FROM Accounts a LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID WHERE a.ClientID = 0 AND NOT a.IsDeleted ORDER BY a.AccountNumber
+$$;
+
+-- frmCentralDisbursing: the payments waiting for disbursing (not printed, not voided).
+CREATE OR REPLACE FUNCTION LoadPendingCDTransactions() RETURNS SETOF APPaymentRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_paymentrows(NULL, NULL) p WHERE NOT p.Printed AND NOT p.Voided ORDER BY p.PaymentDate, p.PaymentID $$;
+CREATE OR REPLACE FUNCTION LoadPendingCDPayments() RETURNS SETOF APPaymentRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_paymentrows(NULL, NULL) p WHERE NOT p.Printed AND NOT p.Voided ORDER BY p.PayeeName, p.PaymentID $$;
+
+-- frmCentralDisbursing: what each waiting payment pays (its applied lines).
+CREATE OR REPLACE FUNCTION LoadPendingCDTransactionDetails() RETURNS TABLE (ID integer, PaymentID integer, InvoiceID integer, InvoiceNumber varchar,
+  LineItemID integer, AccountID integer, AccountName text, CostCenterID integer, CostCenterName varchar, Description varchar, Amount numeric, Applied numeric,
+  Balance numeric, VendorCode varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT d.* FROM Payments p, LATERAL LoadPaymentDetails(p.PaymentID) d WHERE NOT p.Printed AND NOT p.Voided AND NOT p.IsDeleted
+$$;
+CREATE OR REPLACE FUNCTION LoadPendingCDPaymentDetails() RETURNS TABLE (ID integer, PaymentID integer, InvoiceID integer, InvoiceNumber varchar,
+  LineItemID integer, AccountID integer, AccountName text, CostCenterID integer, CostCenterName varchar, Description varchar, Amount numeric, Applied numeric,
+  Balance numeric, VendorCode varchar)
+LANGUAGE sql STABLE AS $$ SELECT * FROM LoadPendingCDTransactionDetails() $$;
+
+-- frmCDPaymentViewer: "EXEC [LoadAllCDPaymentsAP] <all dates>, <start>, <end>, <UserID>" -> the payments in the range.
+CREATE OR REPLACE FUNCTION LoadAllCDPaymentsAP(AllDates integer, StartDate timestamp, EndDate timestamp, UserID integer) RETURNS SETOF APPaymentRow
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ap_paymentrows(NULL, NULL) p WHERE coalesce($1, 0) <> 0 OR p.PaymentDate BETWEEN $2 AND $3 ORDER BY p.PaymentDate DESC, p.PaymentID DESC
+$$;
+
+-- frmCentralDisbursing, 060: "[SaveCDPaymentLink]" @ID, @CDPaymentID, @OriginalPaymentID, @IsDeleted, @UserID
+-- links the disbursing payment to the association payment it stands for -> NewID.
+CREATE OR REPLACE FUNCTION SaveCDPaymentLink(ID integer, CDPaymentID integer, OriginalPaymentID integer, IsDeleted boolean, UserID integer)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE id_ integer := $1;
+BEGIN
+  IF coalesce(id_, 0) <= 0 THEN INSERT INTO CDPaymentLinks (CreatedBy) VALUES ($5) RETURNING CDPaymentLinks.ID INTO id_; END IF;
+  UPDATE CDPaymentLinks l SET CDPaymentID = coalesce($2, 0), OriginalPaymentID = coalesce($3, 0), IsDeleted = coalesce($4, false) WHERE l.ID = id_;
+  RETURN QUERY SELECT id_;
+END $$;
+
+-- frmCentralDisbursing: "[UpdateCDInvoice]" @CDInvoiceID, @UserID: the disbursing invoice is paid (ready to pay, posted).
+CREATE OR REPLACE FUNCTION UpdateCDInvoice(CDInvoiceID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$ UPDATE Invoices SET ReadyToPay = true, ReadyToPayDate = coalesce(ReadyToPayDate, LOCALTIMESTAMP), ModifiedBy = $2, LastModified = LOCALTIMESTAMP WHERE InvoiceID = $1 $$;
+
+-- frmCentralDisbursing: "[RollBackCDInvoice]" @CDInvoiceID, @UserID: a disbursing invoice that failed is voided with its links.
+CREATE OR REPLACE FUNCTION RollBackCDInvoice(CDInvoiceID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Invoices SET Voided = true, VoidDate = LOCALTIMESTAMP, ModifiedBy = $2, LastModified = LOCALTIMESTAMP WHERE InvoiceID = $1;
+  UPDATE CDPaymentLinks SET IsDeleted = true WHERE CDInvoiceID = $1;
+$$;
+
+-- frmCentralDisbursing: "[VoidCDPayment]" @PaymentID, @VoidGLTransactionID, @UserID.
+CREATE OR REPLACE FUNCTION VoidCDPayment(PaymentID integer, VoidGLTransactionID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Payments SET Voided = true, VoidDate = LOCALTIMESTAMP, VoidGLTransactionID = coalesce($2, 0), ModifiedBy = $3, LastModified = LOCALTIMESTAMP WHERE Payments.PaymentID = $1;
+  UPDATE CDPaymentLinks SET IsDeleted = true WHERE CDPaymentID = $1;
+$$;
+
+-- frmCDReports: "EXEC [LoadCDReports] <start>, <end>" -> CDReportID, CDReportDate; frmCentralDisbursing: "[SaveCDReport]" @CDReportHTML, @CDReportDate.
+CREATE OR REPLACE FUNCTION LoadCDReports(StartDate timestamp, EndDate timestamp) RETURNS TABLE (CDReportID integer, CDReportDate timestamp)
+LANGUAGE sql STABLE AS $$ SELECT r.CDReportID, r.CDReportDate FROM CDReports r WHERE r.CDReportDate BETWEEN $1 AND $2 ORDER BY r.CDReportDate DESC $$;
+CREATE OR REPLACE FUNCTION SaveCDReport(CDReportHTML text, CDReportDate timestamp) RETURNS TABLE (NewID integer)
+LANGUAGE sql AS $$ INSERT INTO CDReports (CDReportHTML, CDReportDate) VALUES ($1, coalesce($2, LOCALTIMESTAMP)) RETURNING CDReportID $$;
+
+-- frmCDVendorClientAccountNumbers: "EXEC [LoadAllCDClients]" -> the associations; "EXEC [LoadCDVendorLinks]" ->
+-- the vendors' account numbers at each; "EXEC [SaveCDVendorLinks] <VendorID>, <OPID>, <ClientID>, <number>".
+CREATE OR REPLACE FUNCTION LoadAllCDClients() RETURNS TABLE (ClientID integer, ClientName varchar)
+LANGUAGE sql STABLE AS $$ SELECT c.ClientID, c.ClientName FROM Clients c ORDER BY c.ClientName $$;
+CREATE OR REPLACE FUNCTION LoadCDVendorLinks() RETURNS TABLE (VendorID integer, OPID integer, ClientID integer, AccountNumber varchar, CompanyName varchar, ClientName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.VendorID, a.OtherPayeeID, a.RefID, a.AccountNumber, v.CompanyName, c.ClientName
+  FROM VendorAssignments a LEFT JOIN Vendors v ON v.VendorID = a.VendorID LEFT JOIN Clients c ON c.ClientID = a.RefID
+  WHERE a.RefType = 1 AND coalesce(a.AccountNumber, '') <> '' ORDER BY c.ClientName, v.CompanyName
+$$;
+CREATE OR REPLACE FUNCTION SaveCDVendorLinks(VendorID integer, OPID integer, ClientID integer, AccountNumber text) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE VendorAssignments a SET AccountNumber = $4 WHERE a.VendorID = coalesce($1, 0) AND a.OtherPayeeID = coalesce($2, 0) AND a.RefType = 1 AND a.RefID = $3;
+  IF NOT FOUND THEN
+    INSERT INTO VendorAssignments (VendorID, OtherPayeeID, RefType, RefID, AccountNumber) VALUES (coalesce($1, 0), coalesce($2, 0), 1, $3, $4);
+  END IF;
+END $$;
+
+-- cdacha: "[LoadCDACHBankAccount]" -> the disbursing company's ACH bank account (its tax ID with the first bank account).
+CREATE OR REPLACE FUNCTION LoadCDACHBankAccount() RETURNS TABLE (AccountID integer, BankAccountNumber varchar, RoutingNumber varchar, BankName varchar, TaxIDNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.BankAccountNumber, b.RoutingNumber, b.Name, (SELECT s.TaxIDNumber FROM CDSettings s ORDER BY s.CDSettingID LIMIT 1)
+  FROM Accounts a LEFT JOIN Banks b ON b.BankID = a.BankID WHERE a.ClientID = 0 AND a.IsBankLink AND NOT a.IsDeleted ORDER BY a.AccountID LIMIT 1
+$$;

@@ -87,4 +87,133 @@ Public Class PayablesInvoiceJobTests
         Assert.True(d.SelectFill("SELECT * FROM APApprovals WHERE IsDeleted = 0 AND InvoiceID = " & inv.InvoiceID & " AND ApproverType = 0 ORDER BY ApprovalDate", "A", ds, er), er)
         Assert.Equal("Pat Manager", ds.Tables("A").Rows.Cast(Of DataRow).Single()("ApproverName"))
     End Sub
+    <Fact>
+    Public Sub PayingAnInvoice_TakesTheNextCheckOfTheAccount_AndLeavesNothingOwing()
+        Dim inv As Invoice = NewInvoice("PJ-400")
+        Dim er As String = ""
+        Assert.True(inv.Save(er), er)
+        Dim d As CaliberData.Data = mDB.Data
+        Dim checks As New List(Of Long)
+        For Each amount In {300D, 45.5D}
+            Dim pmt As New Payment(d.ConnectionString, d.URL, d.ConnectionType, 1, False, AlmeVo.Enums.PaymentTypes.Check)
+            pmt.ClientID = 1
+            pmt.PaymentGLAccountID1 = 1
+            pmt.PayeeType = AlmeVo.Enums.ObjectTypes.Vendor
+            pmt.PayeeID = 1
+            pmt.PayeeName = "Greenway Landscaping"
+            pmt.Amount = amount
+            pmt.PaymentDate = New Date(2026, 3, 10)
+            pmt.Invoices.Add(inv)
+            Assert.True(pmt.SaveNoPost(d, er), er)
+            checks.Add(pmt.PostedCheckNumber)
+            Dim line As InvoiceLineItem = inv.LineItems.Cast(Of InvoiceLineItem).Single(Function(l) l.Amount = amount)
+            Dim applied As New AppliedPaymentAP(d.ConnectionString, d.URL, d.ConnectionType, 1) With {
+                .PaymentID = pmt.PaymentID, .InvoiceID = inv.InvoiceID, .LineItemID = line.LineItemID, .PaymentGLAccount = 1, .CostCenterID = line.CostCenterID, .Amount = amount}
+            Assert.True(applied.Save(er), er)
+        Next
+        ' Checks of one account are numbered in series, from its starting number (1001) on.
+        Assert.True(checks(0) >= 1001)
+        Assert.Equal(checks(0) + 1, checks(1))
+        Assert.All(Reload(inv.InvoiceID).LineItems.Cast(Of InvoiceLineItem), Sub(l) Assert.Equal(0D, CDec(l.RemainingBalance)))
+    End Sub
+    <Fact>
+    Public Sub AMemorizedInvoice_IsListedByTheRecurringInvoicesFilter_WithItsCategory()
+        Dim inv As Invoice = NewInvoice("PJ-500")
+        inv.Recurring = True
+        inv.RecInvCategoryID = 2
+        inv.SchFrequency = 3
+        Dim er As String = ""
+        Assert.True(inv.Save(er), er)
+        ' The description falls back to the first line's when none is given.
+        Assert.Equal("Mowing", inv.RecurringDescription)
+
+        ' The filter text as frmRecurringInvoices builds it for one association and one category.
+        Dim ds As New DataSet
+        Assert.True(mDB.Data.SelectFill("EXEC LoadAllRecurringInvoices " & AlmeVo.xNullFunctions.sNull(" AND (i.ClientID = 1) AND (i.RecInvCategoryID = 2)", 1), "Inv", ds, er), er)
+        Dim row As DataRow = ds.Tables("Inv").Rows.Cast(Of DataRow).Single(Function(r) CInt(r("InvoiceID")) = inv.InvoiceID)
+        Assert.Equal("Willow Creek HOA|Greenway Landscaping|Landscaping|345.5", row("ClientName") & "|" & row("Payee") & "|" & row("Category") & "|" & CDec(row("InvoiceTotal")).ToString("0.##"))
+    End Sub
+End Class
+
+' Vendors (vendor management, add vendor): a vendor saved through the program's Vendor class with its
+' assignment to an association, read back as the vendor forms read it (LoadVendor, its assignments).
+Public Class PayablesVendorJobTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Common_Objects.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+    End Sub
+
+    <Fact>
+    Public Sub SavingAVendor_WithAnAssignment_IsLoadedBackWithIt()
+        Dim d As CaliberData.Data = mDB.Data
+        Dim v As New Vendor(d.ConnectionString, d.URL, d.ConnectionType, 1)
+        v.CompanyName = "Clearwater Pools"
+        v.VendorCode = "CLEAR"
+        v.Email = "office@clearwater.example.com"
+        v.Requires1099 = True
+        v.Assignments.Add(New VendorAssignment(0, AlmeVo.Enums.ObjectTypes.Client, 2, VendorAssignment.AssignStates.Assigned) With {.Changed = True})
+        v.AssignmentsChanged = True
+        Dim er As String = ""
+        Assert.True(v.Save(er), er)
+        Assert.True(v.VendorID > 2)
+
+        Dim ds As New DataSet
+        Assert.True(d.SelectFill("EXEC LoadVendor " & v.VendorID, "V", ds, er), er)
+        Dim back As New Vendor(ds.Tables("V").Rows(0), d.ConnectionString, d.URL, d.ConnectionType, 1)
+        Assert.Equal("Clearwater Pools|CLEAR|office@clearwater.example.com|True", back.CompanyName & "|" & back.VendorCode & "|" & back.Email & "|" & back.Requires1099)
+        back.ReloadAssignments()
+        Dim a As VendorAssignment = back.Assignments.Cast(Of VendorAssignment).Single()
+        Assert.Equal("2|Assigned", a.ItemID & "|" & a.AssignState.ToString())
+    End Sub
+End Class
+
+' Vendor credits: a credit saved through the program's VendorCreditMemo, partly applied to an invoice
+' line (VendorCreditApplication), listed back for its payee as the vendor credits form lists it.
+Public Class PayablesVendorCreditJobTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Common_Objects.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+    End Sub
+
+    <Fact>
+    Public Sub ACreditAppliedInPart_IsListedForItsPayee_WithWhatRemainsOpen()
+        Dim d As CaliberData.Data = mDB.Data
+        Dim memo As New VendorCreditMemo(d.ConnectionString, d.URL, d.ConnectionType, 1)
+        memo.ClientID = 2
+        memo.PayeeType = AlmeVo.Enums.ObjectTypes.Vendor
+        memo.PayeeID = 2
+        memo.Amount = 80D
+        memo.Description = "Returned fixtures"
+        memo.EntryDate = New Date(2026, 2, 1)
+        memo.CreditGLAccountID = 17
+        memo.DebitGLAccountID = 13
+        Dim er As String = ""
+        Assert.True(memo.Save(er), er)
+        Dim app As New VendorCreditApplication(d.ConnectionString, d.URL, d.ConnectionType, 1)
+        app.CreditMemoID = memo.ID
+        app.InvoiceID = 2
+        app.LineItemID = 2
+        app.AppliedAmount = 30D
+        Assert.True(app.Save(er), er)
+
+        Dim ds As New DataSet
+        Dim p As OleDb.OleDbParameter() = {AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 2, "@ClientID", ParameterDirection.Input, 0),
+            AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 2, "@PayeeID", ParameterDirection.Input, 0),
+            AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, AlmeVo.Enums.ObjectTypes.Vendor, "@PayeeType", ParameterDirection.Input, 0)}
+        Assert.True(d.ExecuteSPFill("[LoadSpecificVendorInvoiceCredits]", p, "Credits", ds, er), er)
+        Dim row As DataRow = ds.Tables("Credits").Rows.Cast(Of DataRow).Single()
+        Dim back As New VendorCreditMemo(row, d.ConnectionString, d.URL, d.ConnectionType, 1)
+        Assert.Equal("Returned fixtures|80|Bright Spark Electric", back.Description & "|" & back.Amount.ToString("0.##") & "|" & back.PayeeName)
+        Assert.Equal(50D, CDec(row("OpenBalance")))
+    End Sub
 End Class
