@@ -191,3 +191,105 @@ RETURNS timestamp LANGUAGE sql AS $$
   SELECT max(ReversalDate) FROM AppliedPayments
   WHERE (ARTransPaymentID = p_ARTransactionID OR ARTransChargeID = p_ARTransactionID) AND Reversed;
 $$;
+
+-- frmViewARTransactionRecord: "EXEC LoadPayments chargeID" -> the payments applied to this charge, with the amount each applied.
+CREATE OR REPLACE FUNCTION LoadPayments(p_ARTransactionID integer)
+RETURNS TABLE (ARTransPaymentID integer, PostingDate timestamp, Description varchar, PaymentType integer, Amount numeric(19,4), Applied numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT p.ARTransactionID, p.PostingDate, p.Description, COALESCE(p.PaymentType, 0), p.Amount, sum(ap.Amount)::numeric(19,4)
+  FROM AppliedPayments ap JOIN ARTransactions p ON p.ARTransactionID = ap.ARTransPaymentID
+  WHERE ap.ARTransChargeID = p_ARTransactionID AND NOT COALESCE(ap.Reversed, false) AND NOT COALESCE(ap.IsDeleted, false)
+  GROUP BY p.ARTransactionID, p.PostingDate, p.Description, p.PaymentType, p.Amount
+  ORDER BY p.PostingDate, p.ARTransactionID;
+$$;
+
+-- frmViewARTransactionRecord: "EXEC LoadCharges paymentID" -> the charges this payment was applied to: the charge's
+-- open balance, what this payment applied, when, and when the application was made.
+CREATE OR REPLACE FUNCTION LoadCharges(p_ARTransactionID integer)
+RETURNS TABLE (ARTransactionID integer, PostingDate timestamp, PostingCode varchar, Description varchar, Amount numeric(19,4),
+               Balance numeric(19,4), Applied numeric(19,4), AppliedDate timestamp, ApplicationCreated timestamp)
+LANGUAGE sql AS $$
+  SELECT c.ARTransactionID, c.PostingDate, pc.PostingCode, c.Description, c.Amount,
+         (c.Amount - COALESCE((SELECT sum(o.Amount) FROM AppliedPayments o WHERE o.ARTransChargeID = c.ARTransactionID
+                                AND NOT COALESCE(o.Reversed, false) AND NOT COALESCE(o.IsDeleted, false)), 0))::numeric(19,4),
+         sum(ap.Amount)::numeric(19,4), max(ap.PostingDate), max(ap.DateCreated)
+  FROM AppliedPayments ap JOIN ARTransactions c ON c.ARTransactionID = ap.ARTransChargeID
+  LEFT JOIN PostingCodes pc ON pc.PostingCodeID = c.PostingCodeID
+  WHERE ap.ARTransPaymentID = p_ARTransactionID AND NOT COALESCE(ap.Reversed, false) AND NOT COALESCE(ap.IsDeleted, false)
+  GROUP BY c.ARTransactionID, c.PostingDate, pc.PostingCode, c.Description, c.Amount
+  ORDER BY c.PostingDate, c.ARTransactionID;
+$$;
+
+-- frmViewARTransactionRecord: "EXEC LoadRefundCharges refundID" -> the charges a refund was applied to (as LoadCharges).
+CREATE OR REPLACE FUNCTION LoadRefundCharges(p_ARTransactionID integer)
+RETURNS TABLE (ARTransactionID integer, PostingDate timestamp, PostingCode varchar, Description varchar, Amount numeric(19,4),
+               Balance numeric(19,4), Applied numeric(19,4), AppliedDate timestamp, ApplicationCreated timestamp)
+LANGUAGE sql AS $$
+  SELECT * FROM LoadCharges(p_ARTransactionID);
+$$;
+
+-- frmViewARTransactionRecord: "EXEC LoadRelatedTransactions artID" -> the entries that reverse, are reversed by,
+-- changed or were split with this one, each with its relationship.
+CREATE OR REPLACE FUNCTION LoadRelatedTransactions(p_ARTransactionID integer)
+RETURNS TABLE (ARTransactionID integer, PostingDate timestamp, Description varchar, Amount numeric(19,4), Relationship varchar)
+LANGUAGE sql AS $$
+  SELECT r.ARTransactionID, r.PostingDate, r.Description, r.Amount,
+         (CASE WHEN r.ARTransactionID = t.ReversalID OR r.ReversalID = t.ARTransactionID THEN 'Reversal'
+               WHEN r.ARTransactionID = t.PartialReversalID OR r.PartialReversalID = t.ARTransactionID THEN 'Partial Reversal'
+               WHEN r.ARTransactionID = t.ChangedID OR r.ChangedID = t.ARTransactionID THEN 'Changed'
+               ELSE 'Split' END)::varchar
+  FROM ARTransactions t JOIN ARTransactions r ON r.ARTransactionID <> t.ARTransactionID
+   AND ((COALESCE(t.ReversalID, 0) > 0 AND r.ARTransactionID = t.ReversalID) OR r.ReversalID = t.ARTransactionID
+     OR (COALESCE(t.PartialReversalID, 0) > 0 AND r.ARTransactionID = t.PartialReversalID) OR r.PartialReversalID = t.ARTransactionID
+     OR (COALESCE(t.ChangedID, 0) > 0 AND r.ARTransactionID = t.ChangedID) OR r.ChangedID = t.ARTransactionID
+     OR (COALESCE(t.SplitLinkID, 0) > 0 AND r.SplitLinkID = t.SplitLinkID))
+  WHERE t.ARTransactionID = p_ARTransactionID AND NOT COALESCE(r.IsDeleted, false)
+  ORDER BY r.PostingDate, r.ARTransactionID;
+$$;
+
+-- frmViewARTransactionRecord: "EXEC LoadGLEntries glTransactionID" -> the ledger lines of the GL transaction.
+CREATE OR REPLACE FUNCTION LoadGLEntries(p_GLTransactionID integer)
+RETURNS TABLE (GLID integer, PostingDate timestamp, AccountID integer, AccountName varchar, CostCenterName varchar, Description varchar,
+               Debit boolean, Amount numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT g.GLID, g.PostingDate, g.AccountID, a.AccountName::varchar, cc.CostCenterName::varchar, g.Description, COALESCE(g.Debit, false), g.Amount
+  FROM GeneralLedger g LEFT JOIN Accounts a ON a.AccountID = g.AccountID LEFT JOIN CostCenters cc ON cc.CostCenterID = g.CostCenterID
+  WHERE g.TransactionID = p_GLTransactionID AND COALESCE(p_GLTransactionID, 0) > 0 AND NOT COALESCE(g.IsDeleted, false)
+  ORDER BY g.Debit DESC, g.GLID;
+$$;
+
+-- frmViewARTransactionRecord (a refund): "EXEC LoadGLEntriesForInvoice invoiceID" -> the ledger lines of the refund invoice.
+CREATE OR REPLACE FUNCTION LoadGLEntriesForInvoice(p_InvoiceID integer)
+RETURNS TABLE (GLID integer, PostingDate timestamp, AccountID integer, AccountName varchar, CostCenterName varchar, Description varchar,
+               Debit boolean, Amount numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT e.* FROM Invoices i, LATERAL LoadGLEntries(i.GLTransactionID) e WHERE i.InvoiceID = p_InvoiceID;
+$$;
+
+-- frmViewARTransactionRecord: "EXEC LoadAppliedInterest chargeID" -> the interest charged on this entry.
+CREATE OR REPLACE FUNCTION LoadAppliedInterest(p_ARTransactionID integer)
+RETURNS TABLE (ARTransactionID integer, PostingDate timestamp, Description varchar, Interest numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT i.ARTransactionID, COALESCE(i.PostingDate, ai.ProcessingDate), i.Description, ai.Amount::numeric(19,4)
+  FROM AppliedInterest ai LEFT JOIN ARTransactions i ON i.ARTransactionID = ai.InterestARTransactionID
+  WHERE ai.ARTransactionID = p_ARTransactionID AND NOT ai.IsDeleted
+  ORDER BY ai.ProcessingDate, ai.ID;
+$$;
+
+-- frmViewARTransactionRecord: "EXEC LoadAppliedInterestCharges interestID" -> the charges this interest entry was
+-- charged on, with the interest on each.
+CREATE OR REPLACE FUNCTION LoadAppliedInterestCharges(p_ARTransactionID integer)
+RETURNS TABLE (ARTransactionID integer, PostingDate timestamp, Description varchar, Amount numeric(19,4), Interest numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT c.ARTransactionID, c.PostingDate, c.Description, c.Amount, ai.Amount::numeric(19,4)
+  FROM AppliedInterest ai JOIN ARTransactions c ON c.ARTransactionID = ai.ARTransactionID
+  WHERE ai.InterestARTransactionID = p_ARTransactionID AND NOT ai.IsDeleted
+  ORDER BY c.PostingDate, c.ARTransactionID;
+$$;
+
+-- frmViewARTransactionRecord: "EXEC IsValidQUAVENOTransactions artID" (scalar) -> whether the entry came in from the lockbox.
+CREATE OR REPLACE FUNCTION IsValidQUAVENOTransactions(p_ARTransactionID integer)
+RETURNS boolean LANGUAGE sql AS $$
+  SELECT EXISTS (SELECT 1 FROM ARTransactions WHERE ARTransactionID = p_ARTransactionID
+                 AND COALESCE(LockboxRecordID, 0) > 0 AND COALESCE(QUAVENOLockboxType, 0) > 0);
+$$;
