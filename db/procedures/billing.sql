@@ -293,3 +293,74 @@ RETURNS boolean LANGUAGE sql AS $$
   SELECT EXISTS (SELECT 1 FROM ARTransactions WHERE ARTransactionID = p_ARTransactionID
                  AND COALESCE(LockboxRecordID, 0) > 0 AND COALESCE(QUAVENOLockboxType, 0) > 0);
 $$;
+
+-- frmAREntry (Save of a changed entry): "EXEC [UpdateARTransaction] id, paymentType, ref, description, refundInvoiceID,
+-- ach (1/0), achDefID, inDispute (1/0), notation, userID" -> writes the entry's details.
+CREATE OR REPLACE FUNCTION UpdateARTransaction(p_ARTransactionID integer, p_PaymentType integer, p_RefNumber varchar, p_Description varchar,
+                                               p_RefundInvoiceID integer, p_ACH integer, p_ACHDefID integer, p_InDispute integer,
+                                               p_Notation text, p_UserID integer)
+RETURNS integer LANGUAGE sql AS $$
+  UPDATE ARTransactions SET PaymentType = p_PaymentType, RefNumber = p_RefNumber, Description = p_Description,
+         RefundInvoiceID = COALESCE(p_RefundInvoiceID, 0), ACH = COALESCE(p_ACH, 0) <> 0, ACHDefID = COALESCE(p_ACHDefID, 0),
+         InDispute = COALESCE(p_InDispute, 0) <> 0, SupportingText = p_Notation, ModifiedBy = p_UserID, LastModified = LOCALTIMESTAMP
+  WHERE ARTransactionID = p_ARTransactionID;
+  SELECT p_ARTransactionID;
+$$;
+
+-- frmAREntry, frmTransactionAccount (reversing an application): (appliedPaymentID, reversal date, userID) -> the
+-- application is reversed on that date and its charge is open again.
+CREATE OR REPLACE FUNCTION ClearAppliedPaymentByAppliedPaymentID(p_APID integer, p_InputPostingDate timestamp, p_UserID integer)
+RETURNS integer LANGUAGE sql AS $$
+  UPDATE AppliedPayments SET Reversed = true, ReversalDate = COALESCE(p_InputPostingDate, LOCALTIMESTAMP), ModifiedBy = p_UserID,
+         LastModified = LOCALTIMESTAMP WHERE ID = p_APID;
+  UPDATE ARTransactions SET FullyApplied = false, FullyAppliedDate = NULL
+  WHERE ARTransactionID IN (SELECT ARTransChargeID FROM AppliedPayments WHERE ID = p_APID);
+  SELECT p_APID;
+$$;
+
+-- frmTransactionAccount (partial reversal): (appliedPaymentID, reversal date, amount to keep, userID) -> the application
+-- is reversed and the kept amount applied again from that date.
+CREATE OR REPLACE FUNCTION ClearAndRepostAppliedPaymentByAppliedPaymentID(p_APID integer, p_InputPostingDate timestamp, p_Amount numeric, p_UserID integer)
+RETURNS integer LANGUAGE plpgsql AS $$
+DECLARE v_ID integer;
+BEGIN
+  PERFORM ClearAppliedPaymentByAppliedPaymentID(p_APID, p_InputPostingDate, p_UserID);
+  IF COALESCE(p_Amount, 0) <> 0 THEN
+    INSERT INTO AppliedPayments (ARTransChargeID, ARTransPaymentID, Amount, PostingDate, Reversed, ApplicationType, CreatedBy, DateCreated)
+    SELECT ARTransChargeID, ARTransPaymentID, p_Amount, COALESCE(p_InputPostingDate, LOCALTIMESTAMP), false, ApplicationType, p_UserID, LOCALTIMESTAMP
+    FROM AppliedPayments WHERE ID = p_APID RETURNING ID INTO v_ID;
+  END IF;
+  RETURN COALESCE(v_ID, 0);
+END $$;
+
+-- frmAREntry, frmTransactionAccount (auto close): (DelinquencyID, UserID) -> the delinquency is closed today.
+CREATE OR REPLACE FUNCTION CloseDelinquency(p_DelinquencyID integer, p_UserID integer)
+RETURNS integer LANGUAGE sql AS $$
+  UPDATE Delinquencies SET Closed = 1, DateClosed = LOCALTIMESTAMP, ModifiedBy = p_UserID, LastModified = LOCALTIMESTAMP
+  WHERE DelinquencyID = p_DelinquencyID;
+  SELECT p_DelinquencyID;
+$$;
+
+-- frmTransactionAccount: "EXEC [LoadDelinquencyOpenProcesses] clientID, unitAccountID" -> the home's open delinquencies,
+-- each with the balance still owed on its transaction account (all accounts when it names none) and its stage's AutoClose.
+CREATE OR REPLACE FUNCTION LoadDelinquencyOpenProcesses(p_ClientID integer, p_UnitAccountID integer)
+RETURNS TABLE (DelinquencyID integer, ProcessID integer, StageID integer, StageName varchar, TAcctID integer,
+               DelinquentAmount numeric(19,4), AutoClose boolean)
+LANGUAGE sql AS $$
+  SELECT d.DelinquencyID, d.ProcessID, d.StageID, s.StageName, COALESCE(d.TAcctID, 0),
+         GREATEST(COALESCE((SELECT sum(a.Amount) FROM ARTransactions a WHERE a.UnitAccountID = d.UnitAccountID
+                            AND (COALESCE(d.TAcctID, 0) = 0 OR a.TAcctID = d.TAcctID) AND NOT COALESCE(a.IsDeleted, false)), 0), 0)::numeric(19,4),
+         COALESCE(s.AutoClose, false)
+  FROM Delinquencies d LEFT JOIN DelinquencyStages s ON s.StageID = d.StageID
+  WHERE d.UnitAccountID = p_UnitAccountID AND (COALESCE(p_ClientID, 0) = 0 OR d.ClientID = p_ClientID)
+    AND COALESCE(d.Closed, 0) = 0 AND NOT COALESCE(d.IsDeleted, false)
+  ORDER BY d.DelinquencyID;
+$$;
+
+-- frmAREntry: "EXEC [LoadDelinquencyOpenProcessesByUnitAccount] unitAccountID, clientID" -> as LoadDelinquencyOpenProcesses.
+CREATE OR REPLACE FUNCTION LoadDelinquencyOpenProcessesByUnitAccount(p_UnitAccountID integer, p_ClientID integer)
+RETURNS TABLE (DelinquencyID integer, ProcessID integer, StageID integer, StageName varchar, TAcctID integer,
+               DelinquentAmount numeric(19,4), AutoClose boolean)
+LANGUAGE sql AS $$
+  SELECT * FROM LoadDelinquencyOpenProcesses(p_ClientID, p_UnitAccountID);
+$$;
