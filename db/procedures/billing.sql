@@ -364,3 +364,50 @@ RETURNS TABLE (DelinquencyID integer, ProcessID integer, StageID integer, StageN
 LANGUAGE sql AS $$
   SELECT * FROM LoadDelinquencyOpenProcesses(p_ClientID, p_UnitAccountID);
 $$;
+
+-- frmTransactionAccounts (Delete): "EXEC DeleteTransactionAccount taID, userID" -> the account is flagged deleted.
+CREATE OR REPLACE FUNCTION DeleteTransactionAccount(p_TAcctID integer, p_UserID integer)
+RETURNS integer LANGUAGE sql AS $$
+  UPDATE TransactionAccounts SET IsDeleted = true, ModifiedBy = p_UserID, LastModified = LOCALTIMESTAMP WHERE TAcctID = p_TAcctID;
+  SELECT p_TAcctID;
+$$;
+
+-- frmTransactionAccounts (Save, the default link changed): "EXEC UpdateTAcctLinks taID, True|False, userID" -> an account
+-- linked by default gets a link for every client that has none.
+CREATE OR REPLACE FUNCTION UpdateTAcctLinks(p_TAcctID integer, p_DefaultLinkToClient boolean, p_UserID integer)
+RETURNS integer LANGUAGE sql AS $$
+  INSERT INTO LinkClientToTransactionAccount (ClientID, TAcctID, IsDefault, IsDeleted, ModifiedBy, LastModified)
+  SELECT c.ClientID, p_TAcctID, false, false, p_UserID, LOCALTIMESTAMP FROM Clients c
+  WHERE p_DefaultLinkToClient AND NOT EXISTS (SELECT 1 FROM LinkClientToTransactionAccount l WHERE l.ClientID = c.ClientID AND l.TAcctID = p_TAcctID);
+  SELECT p_TAcctID;
+$$;
+
+-- frmClientTransactionAccounts: "EXEC LoadClientTransactionAccountsLinking clientID" -> every transaction account with
+-- the client's link to it (LinkID 0 where there is none).
+CREATE OR REPLACE FUNCTION LoadClientTransactionAccountsLinking(p_ClientID integer)
+RETURNS TABLE (TAcctID integer, TAcctName varchar, Description text, DefaultLinkToClient boolean, InterestBearing boolean, Interest numeric(19,4),
+               ACHOutputAccount boolean, SecDeposit boolean, IsCorpAcctTA boolean, IsDefault boolean, LinkID integer, LinkIsDeleted boolean)
+LANGUAGE sql AS $$
+  SELECT t.TAcctID, t.TAcctName, t.Description, COALESCE(t.DefaultLinkToClient, false), COALESCE(t.InterestBearing, false), COALESCE(t.Interest, 0),
+         COALESCE(t.ACHOutputAccount, false), COALESCE(t.SecDeposit, false), COALESCE(t.IsCorpAcctTA, false),
+         COALESCE(l.IsDefault, false) AND NOT COALESCE(l.IsDeleted, false), COALESCE(l.LinkID, 0), COALESCE(l.IsDeleted, false)
+  FROM TransactionAccounts t
+  LEFT JOIN LATERAL (SELECT * FROM LinkClientToTransactionAccount x WHERE x.ClientID = p_ClientID AND x.TAcctID = t.TAcctID
+                     ORDER BY x.IsDeleted, x.LinkID LIMIT 1) l ON true
+  WHERE NOT COALESCE(t.IsDeleted, false)
+  ORDER BY t.TAcctName;
+$$;
+
+-- frmClientTransactionAccounts (Save): (clientID, taID, isDefault 1/0, isLinked 1/0, userID) -> the client's link row.
+CREATE OR REPLACE FUNCTION UpdateClientTransactionAccountLink(p_ClientID integer, p_TAcctID integer, p_IsDefault integer, p_IsLinked integer, p_UserID integer)
+RETURNS integer LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE LinkClientToTransactionAccount SET IsDefault = COALESCE(p_IsDefault, 0) <> 0, IsDeleted = COALESCE(p_IsLinked, 0) = 0,
+         ModifiedBy = p_UserID, LastModified = LOCALTIMESTAMP
+  WHERE ClientID = p_ClientID AND TAcctID = p_TAcctID;
+  IF NOT FOUND THEN
+    INSERT INTO LinkClientToTransactionAccount (ClientID, TAcctID, IsDefault, IsDeleted, ModifiedBy, LastModified)
+    VALUES (p_ClientID, p_TAcctID, COALESCE(p_IsDefault, 0) <> 0, COALESCE(p_IsLinked, 0) = 0, p_UserID, LOCALTIMESTAMP);
+  END IF;
+  RETURN p_TAcctID;
+END $$;
