@@ -411,3 +411,51 @@ BEGIN
   END IF;
   RETURN p_TAcctID;
 END $$;
+
+-- frmCouponLayout, frmStatementLayouts: "EXEC GetPrinterAdjustments docType, printerName" -> the printer's offsets.
+CREATE OR REPLACE FUNCTION GetPrinterAdjustments(p_DocType integer, p_Name varchar)
+RETURNS SETOF PrinterSettings LANGUAGE sql AS $$
+  SELECT * FROM PrinterSettings WHERE DocType = p_DocType AND Name = p_Name ORDER BY PrinterSettingID;
+$$;
+
+-- frmCouponLayout, frmStatementLayouts: "EXEC SavePrinterAdjustments docType, printerName, upDown, rightLeft, font, userID".
+CREATE OR REPLACE FUNCTION SavePrinterAdjustments(p_DocType integer, p_Name varchar, p_AdjUpDown integer, p_AdjRightLeft integer,
+                                                  p_AdjFont integer, p_UserID integer)
+RETURNS integer LANGUAGE plpgsql AS $$
+DECLARE v_ID integer;
+BEGIN
+  UPDATE PrinterSettings SET AdjUpDown = p_AdjUpDown, AdjRightLeft = p_AdjRightLeft, AdjFont = p_AdjFont, ModifiedBy = p_UserID,
+         LastModified = LOCALTIMESTAMP
+  WHERE DocType = p_DocType AND Name = p_Name RETURNING PrinterSettingID INTO v_ID;
+  IF v_ID IS NULL THEN
+    INSERT INTO PrinterSettings (DocType, Name, AdjUpDown, AdjRightLeft, AdjFont, ModifiedBy, LastModified)
+    VALUES (p_DocType, p_Name, p_AdjUpDown, p_AdjRightLeft, p_AdjFont, p_UserID, LOCALTIMESTAMP) RETURNING PrinterSettingID INTO v_ID;
+  END IF;
+  RETURN v_ID;
+END $$;
+
+-- Statements, frmTransactionAccount: "EXEC [GetAllPrinterSettings]" -> every printer's offsets.
+CREATE OR REPLACE FUNCTION GetAllPrinterSettings()
+RETURNS SETOF PrinterSettings LANGUAGE sql AS $$
+  SELECT * FROM PrinterSettings ORDER BY DocType, Name;
+$$;
+
+-- FrmStatementLayout, Statements, frmRunStatements: "EXEC GetStatementAdjustments" -> the address block offsets.
+CREATE OR REPLACE FUNCTION GetStatementAdjustments()
+RETURNS SETOF StatementAdjustments LANGUAGE sql AS $$
+  SELECT * FROM StatementAdjustments ORDER BY ID;
+$$;
+
+-- FrmStatementLayout (Save): the six offsets -> the one row of statement adjustments.
+CREATE OR REPLACE FUNCTION SaveStatementAdjustments(p_RecUpDown integer, p_RecLeftRight integer, p_RecFont numeric, p_RetUpDown integer,
+                                                    p_RetLeftRight integer, p_RetFont numeric)
+RETURNS integer LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE StatementAdjustments SET RecUpDown = p_RecUpDown, RecLeftRight = p_RecLeftRight, RecFont = p_RecFont,
+         RetUpDown = p_RetUpDown, RetLeftRight = p_RetLeftRight, RetFont = p_RetFont;
+  IF NOT FOUND THEN
+    INSERT INTO StatementAdjustments (RecUpDown, RecLeftRight, RecFont, RetUpDown, RetLeftRight, RetFont)
+    VALUES (p_RecUpDown, p_RecLeftRight, p_RecFont, p_RetUpDown, p_RetLeftRight, p_RetFont);
+  END IF;
+  RETURN 1;
+END $$;

@@ -18,3 +18,22 @@ ALTER TABLE LinkClientToTransactionAccount ADD COLUMN IF NOT EXISTS LinkID seria
 ALTER TABLE LinkClientToTransactionAccount ADD COLUMN IF NOT EXISTS TAcctID integer;
 ALTER TABLE LinkClientToTransactionAccount ADD COLUMN IF NOT EXISTS ModifiedBy integer;
 ALTER TABLE LinkClientToTransactionAccount ADD COLUMN IF NOT EXISTS LastModified timestamp;
+
+-- The offsets saved for each printer and kind of document (coupons, statements).
+CREATE TABLE IF NOT EXISTS PrinterSettings (PrinterSettingID serial PRIMARY KEY);
+ALTER TABLE PrinterSettings ADD COLUMN IF NOT EXISTS DocType integer;
+ALTER TABLE PrinterSettings ADD COLUMN IF NOT EXISTS Name varchar(255);
+ALTER TABLE PrinterSettings ADD COLUMN IF NOT EXISTS AdjUpDown integer DEFAULT 0;
+ALTER TABLE PrinterSettings ADD COLUMN IF NOT EXISTS AdjRightLeft integer DEFAULT 0;
+ALTER TABLE PrinterSettings ADD COLUMN IF NOT EXISTS AdjFont integer DEFAULT 0;
+ALTER TABLE PrinterSettings ADD COLUMN IF NOT EXISTS ModifiedBy integer;
+ALTER TABLE PrinterSettings ADD COLUMN IF NOT EXISTS LastModified timestamp;
+
+-- The statement's address block offsets (StatementAdjustments): one row.
+CREATE TABLE IF NOT EXISTS StatementAdjustments (ID serial PRIMARY KEY);
+ALTER TABLE StatementAdjustments ADD COLUMN IF NOT EXISTS RecUpDown integer DEFAULT 0;
+ALTER TABLE StatementAdjustments ADD COLUMN IF NOT EXISTS RecLeftRight integer DEFAULT 0;
+ALTER TABLE StatementAdjustments ADD COLUMN IF NOT EXISTS RecFont numeric(19,4) DEFAULT 0;
+ALTER TABLE StatementAdjustments ADD COLUMN IF NOT EXISTS RetUpDown integer DEFAULT 0;
+ALTER TABLE StatementAdjustments ADD COLUMN IF NOT EXISTS RetLeftRight integer DEFAULT 0;
+ALTER TABLE StatementAdjustments ADD COLUMN IF NOT EXISTS RetFont numeric(19,4) DEFAULT 0;
