@@ -78,10 +78,10 @@ LANGUAGE sql AS $$
   ORDER BY a.PostingDate, a.ARTransactionID;
 $$;
 
--- StatementDefinition.Save: (StatementDefID or 0, ClientID, Name, BankID, IncludeCoupons, EmployeeID, @NewID out)
+-- StatementDefinition.Save: (StatementDefID or 0, ClientID, Name, BankID, IncludeCoupons, EmployeeID; @NewID read back)
 -- -> writes the definition; an existing one's account links are cleared, SaveStatementTAID adds them again.
 CREATE OR REPLACE FUNCTION SaveStatementDefinition(p_StatementDefID integer, p_ClientID integer, p_Name varchar, p_BankID integer,
-                                                   p_IncludeCoupons boolean, p_EmployeeID integer, p_NewID integer)
+                                                   p_IncludeCoupons boolean, p_EmployeeID integer)
 RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
 DECLARE v_ID integer := COALESCE(p_StatementDefID, 0);
 BEGIN

@@ -1,0 +1,84 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+' The billing jobs (issue 21) on the local database, through the forms and classes the program opens
+' for them, behind the edition check (the session set up as after the login, on the sample
+' association 1 'Willow Creek HOA').
+Public Class BillingJobTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Caliber.Globals.DT = mDB.Data
+        Common_Objects.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+        Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+        Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(New Common_Objects.Client(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1) With {.ClientID = 1})
+    End Sub
+
+    Private Sub Exec(sql As String)
+        Dim er As String = ""
+        Assert.True(mDB.Data.ExecuteSQL(sql, er), er)
+    End Sub
+
+    Private Shared Function Member(o As Object, name As String) As Object
+        Dim t As Type = o.GetType()
+        Do
+            Dim f As FieldInfo = t.GetField(name, Any)
+            If f IsNot Nothing Then Return f.GetValue(o)
+            Dim p As PropertyInfo = t.GetProperty(name, Any)
+            If p IsNot Nothing Then Return p.GetValue(o)
+            t = t.BaseType
+        Loop
+    End Function
+
+    Private Shared Sub Invoke(o As Object, name As String, ParamArray args As Object())
+        o.GetType().GetMethod(name, Any).Invoke(o, args)
+    End Sub
+
+    ' Unit billing parameters (frmUnitBillingParameters): the list saved by the form is the list it
+    ' shows when it opens again; a parameter taken out of the list stays out.
+    <Fact>
+    Public Sub UnitBillingParameters_SavedByTheForm_AreListedWhenItOpensAgain()
+        Exec("DELETE FROM UnitBillingParameters; INSERT INTO UnitBillingParameters (Parameter) VALUES ('Old Parameter')")
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmUnitBillingParameters()
+                        Invoke(f, "LoadBillingParameters")
+                        Dim lst = CType(Member(f, "lstMain"), ControlsLib.TGListBox)
+                        lst.Items.Clear()
+                        lst.Items.Add(New Common_Objects.ListItem("Ownership", 0))
+                        lst.Items.Add(New Common_Objects.ListItem("Square Feet", 0))
+                        Invoke(f, "btnSave_Click", Nothing, EventArgs.Empty)
+                    End Using
+                    Using f As New Caliber.frmUnitBillingParameters()
+                        Invoke(f, "LoadBillingParameters")
+                        Dim lst = CType(Member(f, "lstMain"), ControlsLib.TGListBox)
+                        Assert.Equal({"Ownership", "Square Feet"}, lst.Items.Cast(Of Common_Objects.ListItem).Select(Function(li) li.Text).ToArray())
+                    End Using
+                End Sub)
+    End Sub
+
+    ' Statements: a statement definition saved by its class opens in frmStatementDefinition with
+    ' its name, bank, coupon choice and transaction accounts.
+    <Fact>
+    Public Sub StatementDefinition_SavedByItsClass_OpensWithItsAccountsChecked()
+        Dim er As String = ""
+        Dim def As New Caliber.StatementDefinition(1) With {.Name = "Quarterly", .BankID = 1, .IncludePaymentCoupon = True}
+        def.TransactionAccounts.Add(1)
+        def.TransactionAccounts.Add(2)
+        Assert.True(def.Save(er), er)
+        Assert.True(def.StatementDefID > 0)
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmStatementDefinition(1, def.StatementDefID)
+                        Assert.Equal("Quarterly", f.Definition.Name)
+                        Assert.Equal({1, 2}, f.Definition.TransactionAccounts.Cast(Of Integer).ToArray())
+                        Assert.True(CType(Member(f, "chkCoupons"), ControlsLib.TGCheckBox).Checked)
+                        Assert.Equal(2, CType(Member(f, "clbTransactionAccounts"), ControlsLib.TGCheckedListBox).CheckedIndices.Count)
+                    End Using
+                End Sub)
+    End Sub
+End Class
