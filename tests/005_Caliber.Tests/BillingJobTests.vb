@@ -16,6 +16,8 @@ Public Class BillingJobTests
         Caliber.Globals.DT = mDB.Data
         Common_Objects.Globals.DT = mDB.Data
         SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+        ' The deposit settings, as the main window loads them after the login.
+        Caliber.Globals.gDepositSettings = New Common_Objects.DepositSettings()
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
         Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(New Common_Objects.Client(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1) With {.ClientID = 1})
     End Sub
@@ -35,6 +37,15 @@ Public Class BillingJobTests
             t = t.BaseType
         Loop
     End Function
+
+    Private Shared Sub SetMember(o As Object, name As String, value As Object)
+        Dim t As Type = o.GetType()
+        Do
+            Dim f As FieldInfo = t.GetField(name, Any)
+            If f IsNot Nothing Then f.SetValue(o, value) : Return
+            t = t.BaseType
+        Loop
+    End Sub
 
     Private Shared Sub Invoke(o As Object, name As String, ParamArray args As Object())
         o.GetType().GetMethod(name, Any).Invoke(o, args)
@@ -78,6 +89,27 @@ Public Class BillingJobTests
                         Assert.Equal({1, 2}, f.Definition.TransactionAccounts.Cast(Of Integer).ToArray())
                         Assert.True(CType(Member(f, "chkCoupons"), ControlsLib.TGCheckBox).Checked)
                         Assert.Equal(2, CType(Member(f, "clbTransactionAccounts"), ControlsLib.TGCheckedListBox).CheckedIndices.Count)
+                    End Using
+                End Sub)
+    End Sub
+    ' A homeowner's transaction account (frmTransactionAccount): the ledger lists the account's
+    ' charges and payments in posting order with the running balance.
+    <Fact>
+    Public Sub TransactionAccount_ListsTheChargesAndPaymentsWithTheRunningBalance()
+        Exec("DELETE FROM ARTransactions WHERE UnitAccountID = 3 AND TAcctID = 1;" &
+             "INSERT INTO ARTransactions (ClientID, UnitAccountID, TAcctID, PostingCodeID, PostingDate, Amount, Description) VALUES " &
+             "(1, 3, 1, 1, '2026-01-01', 200, 'January assessment'), (1, 3, 1, 3, '2026-01-05', -75, 'Payment')")
+        ' The divisions, associations and groups, as the main window loads them after the login.
+        Caliber.Globals.gCore.LoadStubs()
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmTransactionAccount()
+                        SetMember(f, "mCurUnitAccount", New Common_Objects.UnitAccount() With {.ID = 3})
+                        SetMember(f, "mCurUnitTransactionAccount", New Common_Objects.TransactionAccount() With {.TAcctID = 1})
+                        SetMember(f, "bIsNormal", True)
+                        Invoke(f, "LoadThisTransactionAccount")
+                        Dim rows = CType(Member(f, "SourceDT"), System.Data.DataTable).Rows
+                        Assert.Equal(2, rows.Count)
+                        Assert.Equal(125D, CDec(rows(1)("Balance")))
                     End Using
                 End Sub)
     End Sub
