@@ -459,3 +459,55 @@ BEGIN
   END IF;
   RETURN 1;
 END $$;
+
+-- frmCouponLayout, frmStatementLayouts, Statements, frmRunStatements...: "EXEC LoadCouponSettings" -> the coupon layouts.
+CREATE OR REPLACE FUNCTION LoadCouponSettings()
+RETURNS SETOF CouponSettings LANGUAGE sql AS $$
+  SELECT * FROM CouponSettings WHERE NOT COALESCE(IsDeleted, false) ORDER BY Name, CouponSettingID;
+$$;
+
+-- frmCouponLayout, frmStatementLayouts (Delete): (@CouponSettingID) -> how many banks use the layout.
+CREATE OR REPLACE FUNCTION CheckCouponSettingUsage(p_CouponSettingID integer)
+RETURNS integer LANGUAGE sql AS $$
+  SELECT count(*)::integer FROM Banks WHERE CouponSettingID = p_CouponSettingID AND NOT COALESCE(IsDeleted, false);
+$$;
+
+-- ClientCouponSetting.Save: (@ID or 0, ClientID, type, coupon code, vendor code, mail code, BAC code, BAC suffix,
+-- BAC include account, message 1, message 2, IsDeleted, UserID; @NewID read back) -> the client's coupon setting.
+CREATE OR REPLACE FUNCTION SaveClientCouponSetting(p_ID integer, p_ClientID integer, p_ClientCouponType integer, p_ClientCouponCode varchar,
+                                                   p_ClientVendorCode varchar, p_ClientCouponMailCode integer, p_BACClientCode varchar,
+                                                   p_BACClientSuffix varchar, p_BACIncludeTransAccount boolean, p_Message1 varchar,
+                                                   p_Message2 varchar, p_IsDeleted boolean, p_UserID integer)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE v_ID integer := COALESCE(p_ID, 0);
+BEGIN
+  IF v_ID > 0 THEN
+    UPDATE ClientCouponSettings SET ClientID = p_ClientID, ClientCouponTypeID = p_ClientCouponType, ClientCouponCode = p_ClientCouponCode,
+           ClientVendorCode = p_ClientVendorCode, ClientCouponMailCode = p_ClientCouponMailCode, BACClientCode = p_BACClientCode,
+           BACClientSuffix = p_BACClientSuffix, BACIncludeTransAccount = p_BACIncludeTransAccount, Message1 = p_Message1,
+           Message2 = p_Message2, IsDeleted = p_IsDeleted, ModifiedBy = p_UserID, LastModified = LOCALTIMESTAMP
+    WHERE ID = v_ID;
+  ELSE
+    INSERT INTO ClientCouponSettings (ClientID, ClientCouponTypeID, ClientCouponCode, ClientVendorCode, ClientCouponMailCode, BACClientCode,
+                                      BACClientSuffix, BACIncludeTransAccount, Message1, Message2, IsDeleted, ModifiedBy, LastModified)
+    VALUES (p_ClientID, p_ClientCouponType, p_ClientCouponCode, p_ClientVendorCode, p_ClientCouponMailCode, p_BACClientCode,
+            p_BACClientSuffix, p_BACIncludeTransAccount, p_Message1, p_Message2, p_IsDeleted, p_UserID, LOCALTIMESTAMP)
+    RETURNING ID INTO v_ID;
+  END IF;
+  RETURN QUERY SELECT v_ID;
+END $$;
+
+-- frmRunStatements: "EXEC [LoadClientCouponSettingsByBank] clientID, bankID" -> the client's coupon settings (the
+-- settings carry no bank of their own).
+CREATE OR REPLACE FUNCTION LoadClientCouponSettingsByBank(p_ClientID integer, p_BankID integer)
+RETURNS SETOF ClientCouponSettings LANGUAGE sql AS $$
+  SELECT * FROM ClientCouponSettings WHERE ClientID = p_ClientID AND NOT COALESCE(IsDeleted, false) ORDER BY ID;
+$$;
+
+-- frmRunStatements: (@ClientID, @BankID) scalar -> whether the client's statement definition for the bank includes
+-- coupons (no row: the caller takes True).
+CREATE OR REPLACE FUNCTION GetClientBankCouponSetting(p_ClientID integer, p_BankID integer)
+RETURNS boolean LANGUAGE sql AS $$
+  SELECT IncludeCoupons FROM StatementDefinitions
+  WHERE ClientID = p_ClientID AND BankID = p_BankID AND NOT COALESCE(IsDeleted, false) ORDER BY StatementDefID DESC LIMIT 1;
+$$;

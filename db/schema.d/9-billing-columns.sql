@@ -37,3 +37,21 @@ ALTER TABLE StatementAdjustments ADD COLUMN IF NOT EXISTS RecFont numeric(19,4) 
 ALTER TABLE StatementAdjustments ADD COLUMN IF NOT EXISTS RetUpDown integer DEFAULT 0;
 ALTER TABLE StatementAdjustments ADD COLUMN IF NOT EXISTS RetLeftRight integer DEFAULT 0;
 ALTER TABLE StatementAdjustments ADD COLUMN IF NOT EXISTS RetFont numeric(19,4) DEFAULT 0;
+
+-- A client's coupon output settings (ClientCouponSetting).
+CREATE TABLE IF NOT EXISTS ClientCouponSettings (ID serial PRIMARY KEY);
+ALTER TABLE ClientCouponSettings ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE ClientCouponSettings ADD COLUMN IF NOT EXISTS ClientCouponTypeID integer DEFAULT 0;
+ALTER TABLE ClientCouponSettings ADD COLUMN IF NOT EXISTS ClientCouponCode varchar(10);
+ALTER TABLE ClientCouponSettings ADD COLUMN IF NOT EXISTS ClientVendorCode varchar(10);
+ALTER TABLE ClientCouponSettings ADD COLUMN IF NOT EXISTS ClientCouponMailCode integer DEFAULT 0;
+ALTER TABLE ClientCouponSettings ADD COLUMN IF NOT EXISTS BACClientCode varchar(10);
+ALTER TABLE ClientCouponSettings ADD COLUMN IF NOT EXISTS BACClientSuffix varchar(10);
+ALTER TABLE ClientCouponSettings ADD COLUMN IF NOT EXISTS BACIncludeTransAccount boolean DEFAULT false;
+ALTER TABLE ClientCouponSettings ADD COLUMN IF NOT EXISTS Message1 varchar(40);
+ALTER TABLE ClientCouponSettings ADD COLUMN IF NOT EXISTS Message2 varchar(40);
+ALTER TABLE ClientCouponSettings ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT false;
+ALTER TABLE ClientCouponSettings ADD COLUMN IF NOT EXISTS ModifiedBy integer;
+ALTER TABLE ClientCouponSettings ADD COLUMN IF NOT EXISTS LastModified timestamp;
+CREATE TABLE IF NOT EXISTS Banks (BankID serial PRIMARY KEY);
+ALTER TABLE Banks ADD COLUMN IF NOT EXISTS CouponSettingID integer;
