@@ -511,3 +511,35 @@ RETURNS boolean LANGUAGE sql AS $$
   SELECT IncludeCoupons FROM StatementDefinitions
   WHERE ClientID = p_ClientID AND BankID = p_BankID AND NOT COALESCE(IsDeleted, false) ORDER BY StatementDefID DESC LIMIT 1;
 $$;
+
+-- frmBillingRecords: "EXEC LoadBillingRecords clientID" -> the client's billing records, with the unit billing
+-- parameter named by CalcType (Parameter), its cost center's name and how many homes it bills (ItemCount).
+CREATE OR REPLACE FUNCTION LoadBillingRecords(p_ClientID integer)
+RETURNS TABLE (BillingRecordID integer, ClientID integer, Name varchar, PostingCodeID integer, Description varchar, Amount numeric(19,4),
+               CalcType integer, PostingDay integer, Frequency integer, StartDate timestamp, EndDate timestamp, ACH boolean,
+               CostCenterID integer, BilledItemType integer, RecordNumber integer, AppendFrequency boolean, AssetTypeID integer,
+               TAcctID integer, ItemCount integer, Parameter varchar, CostCenterName varchar)
+LANGUAGE sql AS $$
+  SELECT b.BillingRecordID, b.ClientID, b.Name, b.PostingCodeID, b.Description, b.Amount, COALESCE(b.CalcType, 0), COALESCE(b.PostingDay, 1),
+         COALESCE(b.Frequency, 0), b.StartDate, b.EndDate, COALESCE(b.ACH, false), COALESCE(b.CostCenterID, 0), COALESCE(b.BilledItemType, 0),
+         COALESCE(b.RecordNumber, 0), COALESCE(b.AppendFrequency, false), COALESCE(b.AssetTypeID, 0), COALESCE(b.TAcctID, 0),
+         (CASE WHEN COALESCE(b.UnitAccountID, 0) > 0 THEN 1 ELSE 0 END)::integer, p.Parameter, cc.CostCenterName::varchar
+  FROM BillingRecords b LEFT JOIN UnitBillingParameters p ON p.ParameterID = b.CalcType AND b.CalcType > 0 AND NOT p.IsDeleted
+  LEFT JOIN CostCenters cc ON cc.CostCenterID = b.CostCenterID
+  WHERE b.ClientID = p_ClientID AND NOT COALESCE(b.IsDeleted, false)
+  ORDER BY b.Name, b.BillingRecordID;
+$$;
+
+-- frmBillingEntry, frmBillingPreviewDX: "EXEC SaveBillingRun brID, clientID, batchID, today, postingDate, userID" -> the run.
+CREATE OR REPLACE FUNCTION SaveBillingRun(p_BillingRecordID integer, p_ClientID integer, p_BatchID integer, p_RunDate timestamp,
+                                          p_PostingDate timestamp, p_UserID integer)
+RETURNS integer LANGUAGE sql AS $$
+  INSERT INTO BillingRuns (BillingRecordID, ClientID, BatchID, RunDate, PostingDate, CreatedBy)
+  VALUES (p_BillingRecordID, p_ClientID, p_BatchID, p_RunDate, p_PostingDate, p_UserID) RETURNING BillingRunID;
+$$;
+
+-- frmBillingRecord: "EXEC GetBillingRunCount brID, postingDate" (scalar) -> how often the record was posted for that date.
+CREATE OR REPLACE FUNCTION GetBillingRunCount(p_BillingRecordID integer, p_PostingDate timestamp)
+RETURNS integer LANGUAGE sql AS $$
+  SELECT count(*)::integer FROM BillingRuns WHERE BillingRecordID = p_BillingRecordID AND PostingDate::date = p_PostingDate::date;
+$$;

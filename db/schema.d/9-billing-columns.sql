@@ -55,3 +55,34 @@ ALTER TABLE ClientCouponSettings ADD COLUMN IF NOT EXISTS ModifiedBy integer;
 ALTER TABLE ClientCouponSettings ADD COLUMN IF NOT EXISTS LastModified timestamp;
 CREATE TABLE IF NOT EXISTS Banks (BankID serial PRIMARY KEY);
 ALTER TABLE Banks ADD COLUMN IF NOT EXISTS CouponSettingID integer;
+
+-- Billing records: the columns BillingRecord and frmBillingRecords read beside the core ones.
+CREATE TABLE IF NOT EXISTS BillingRecords (BillingRecordID serial PRIMARY KEY);
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS Name varchar(100);
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS PostingCodeID integer;
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS Description varchar(255);
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS Amount numeric(19,4) DEFAULT 0;
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS CalcType integer DEFAULT 0;
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS PostingDay integer DEFAULT 1;
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS Frequency integer DEFAULT 0;
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS StartDate timestamp;
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS EndDate timestamp;
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS ACH boolean DEFAULT false;
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS CostCenterID integer DEFAULT 0;
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS BilledItemType integer DEFAULT 0;
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS RecordNumber integer DEFAULT 0;
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS AppendFrequency boolean DEFAULT false;
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS AssetTypeID integer DEFAULT 0;
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS TAcctID integer DEFAULT 0;
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT false;
+
+-- Each posting of a billing record (SaveBillingRun), counted by GetBillingRunCount.
+CREATE TABLE IF NOT EXISTS BillingRuns (BillingRunID serial PRIMARY KEY);
+ALTER TABLE BillingRuns ADD COLUMN IF NOT EXISTS BillingRecordID integer;
+ALTER TABLE BillingRuns ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE BillingRuns ADD COLUMN IF NOT EXISTS BatchID integer;
+ALTER TABLE BillingRuns ADD COLUMN IF NOT EXISTS RunDate timestamp;
+ALTER TABLE BillingRuns ADD COLUMN IF NOT EXISTS PostingDate timestamp;
+ALTER TABLE BillingRuns ADD COLUMN IF NOT EXISTS CreatedBy integer;
+ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS UnitAccountID integer;

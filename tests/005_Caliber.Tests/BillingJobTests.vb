@@ -113,4 +113,22 @@ Public Class BillingJobTests
                     End Using
                 End Sub)
     End Sub
+    ' Billing records (frmBillingRecords): the association's billing records are listed with their
+    ' posting code, amount and posting day.
+    <Fact>
+    Public Sub BillingRecords_AreListedForTheAssociation()
+        Exec("DELETE FROM BillingRecords;" &
+             "INSERT INTO BillingRecords (ClientID, UnitAccountID, Name, PostingCodeID, Amount, CalcType, PostingDay, Frequency, StartDate, EndDate) " &
+             "VALUES (1, 1, 'Monthly Dues', 1, 150, 0, 1, 0, '2026-01-01', '2030-12-31'), (2, 4, 'Owner Dues', 4, 200, 0, 1, 0, '2026-01-01', '2030-12-31')")
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmBillingRecords()
+                        SetMember(f, "_bwLoad", New System.ComponentModel.BackgroundWorker())
+                        SetMember(f, "mSettings", Activator.CreateInstance(GetType(Caliber.frmBillingRecords).GetNestedType("BillingRecordToolboxSettings", BindingFlags.NonPublic)))
+                        Invoke(f, "LoadBillingRecords")
+                        Dim grid = CType(Member(f, "dgMain"), ControlsLib.DJDataGridView)
+                        Assert.Equal(1, grid.AllRows.Count)
+                        Assert.Equal("Monthly Dues", CStr(grid.GetCellValue(grid.AllRows(0), 0)))
+                    End Using
+                End Sub)
+    End Sub
 End Class
