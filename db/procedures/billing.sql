@@ -543,3 +543,65 @@ CREATE OR REPLACE FUNCTION GetBillingRunCount(p_BillingRecordID integer, p_Posti
 RETURNS integer LANGUAGE sql AS $$
   SELECT count(*)::integer FROM BillingRuns WHERE BillingRecordID = p_BillingRecordID AND PostingDate::date = p_PostingDate::date;
 $$;
+
+-- frmBillingEntry, frmBilling: "EXEC LoadGroupsShortByClientID clientID" -> the client's groups (names and codes).
+CREATE OR REPLACE FUNCTION LoadGroupsShortByClientID(p_ClientID integer)
+RETURNS TABLE (GroupID integer, ClientID integer, GroupName varchar, GroupCode varchar, ParentID integer, ParentType integer, Inactive boolean)
+LANGUAGE sql AS $$
+  SELECT g.GroupID, g.ClientID, g.GroupName::varchar, g.GroupCode::varchar, COALESCE(g.ParentID, 0), COALESCE(g.ParentType, 0), COALESCE(g.Inactive, false)
+  FROM Groups g WHERE g.ClientID = p_ClientID AND NOT COALESCE(g.IsDeleted, false) ORDER BY g.GroupName;
+$$;
+
+-- frmRunStatements: "EXEC [LoadGroupsShort]" -> every group (names and codes) with its client.
+CREATE OR REPLACE FUNCTION LoadGroupsShort()
+RETURNS TABLE (GroupID integer, ClientID integer, GroupName varchar, GroupCode varchar, ParentID integer, ParentType integer, Inactive boolean)
+LANGUAGE sql AS $$
+  SELECT g.GroupID, g.ClientID, g.GroupName::varchar, g.GroupCode::varchar, COALESCE(g.ParentID, 0), COALESCE(g.ParentType, 0), COALESCE(g.Inactive, false)
+  FROM Groups g WHERE NOT COALESCE(g.IsDeleted, false) ORDER BY g.ClientID, g.GroupName;
+$$;
+
+-- frmBilling (@ClientID): the client's cost centers; CostCenter is the name the grid's lookup shows.
+CREATE OR REPLACE FUNCTION BillingLoadCostCenters(p_ClientID integer)
+RETURNS TABLE (CostCenterID integer, ClientID integer, CostCenterNumber varchar, CostCenterName varchar, CostCenter varchar)
+LANGUAGE sql AS $$
+  SELECT c.CostCenterID, c.ClientID, c.CostCenterNumber::text::varchar, c.CostCenterName::varchar,
+         (CASE WHEN COALESCE(c.CostCenterNumber::text, '') = '' THEN c.CostCenterName ELSE c.CostCenterNumber::text || ' - ' || c.CostCenterName END)::varchar
+  FROM CostCenters c WHERE c.ClientID = p_ClientID AND NOT COALESCE(c.IsDeleted, false) ORDER BY c.CostCenterNumber, c.CostCenterName;
+$$;
+
+-- frmBillingEntry: "EXEC LoadBRCostCenters clientID" -> the client's cost centers.
+CREATE OR REPLACE FUNCTION LoadBRCostCenters(p_ClientID integer)
+RETURNS TABLE (CostCenterID integer, ClientID integer, CostCenterNumber varchar, CostCenterName varchar, CostCenter varchar)
+LANGUAGE sql AS $$
+  SELECT * FROM BillingLoadCostCenters(p_ClientID);
+$$;
+
+-- frmBillingPreviewDX: "EXEC [LoadAllCostCenters]" -> every client's cost centers.
+CREATE OR REPLACE FUNCTION LoadAllCostCenters()
+RETURNS TABLE (CostCenterID integer, ClientID integer, CostCenterNumber varchar, CostCenterName varchar, CostCenter varchar)
+LANGUAGE sql AS $$
+  SELECT c.CostCenterID, c.ClientID, c.CostCenterNumber::text::varchar, c.CostCenterName::varchar,
+         (CASE WHEN COALESCE(c.CostCenterNumber::text, '') = '' THEN c.CostCenterName ELSE c.CostCenterNumber::text || ' - ' || c.CostCenterName END)::varchar
+  FROM CostCenters c WHERE NOT COALESCE(c.IsDeleted, false) ORDER BY c.ClientID, c.CostCenterNumber;
+$$;
+
+-- frmBilling (@ClientID): the client's linked transaction accounts, IsDefault as 1/0 (the caller selects "IsDefault = 1").
+CREATE OR REPLACE FUNCTION BillingLoadClientTransactionAccounts(p_ClientID integer)
+RETURNS TABLE (ClientID integer, TAcctID integer, TAcctName varchar, IsDefault integer, LinkIsDeleted boolean)
+LANGUAGE sql AS $$
+  SELECT p_ClientID, l.TAcctID, l.TAcctName, (CASE WHEN l.IsDefault THEN 1 ELSE 0 END), l.LinkIsDeleted
+  FROM LoadClientTransactionAccountsLinking(p_ClientID) l
+  WHERE (l.LinkID > 0 AND NOT l.LinkIsDeleted) OR (l.LinkID = 0 AND l.DefaultLinkToClient);
+$$;
+
+-- frmBillingPreviewDX: "EXEC LoadAllTransactionAccounts" -> every transaction account.
+CREATE OR REPLACE FUNCTION LoadAllTransactionAccounts()
+RETURNS SETOF TransactionAccounts LANGUAGE sql AS $$
+  SELECT * FROM TransactionAccounts WHERE NOT COALESCE(IsDeleted, false) ORDER BY TAcctName;
+$$;
+
+-- frmBillingPreviewDX: "EXEC LoadAllPostingCodesShort" -> every client's posting codes.
+CREATE OR REPLACE FUNCTION LoadAllPostingCodesShort()
+RETURNS SETOF PostingCodes LANGUAGE sql AS $$
+  SELECT * FROM PostingCodes WHERE NOT COALESCE(IsDeleted, false) ORDER BY ClientID, PostingCode;
+$$;
