@@ -605,3 +605,34 @@ CREATE OR REPLACE FUNCTION LoadAllPostingCodesShort()
 RETURNS SETOF PostingCodes LANGUAGE sql AS $$
   SELECT * FROM PostingCodes WHERE NOT COALESCE(IsDeleted, false) ORDER BY ClientID, PostingCode;
 $$;
+
+-- BillingRecordImportOptions.LoadOptions: "EXEC LoadBillingRecordImportOptions importDefID" -> the definition's options.
+CREATE OR REPLACE FUNCTION LoadBillingRecordImportOptions(p_ImportDefID integer)
+RETURNS TABLE (BRImportID integer, BRClientID integer, BRPostingCodeID integer, BRDesc varchar, BRTransAcctID integer,
+               BRCostCenterID integer, BRAch boolean, BRPaymentType integer)
+LANGUAGE sql AS $$
+  SELECT o.BRImportID, o.ClientID, o.PostingCodeID, o.Description, o.TransAcctID, o.CostCenterID, COALESCE(o.ACH, false), o.PaymentType
+  FROM BillingRecordImportOptions o WHERE o.ImportDefID = p_ImportDefID ORDER BY o.BRImportID;
+$$;
+
+-- frmBillingRecordImportOptions (Save): (ImportDefID, ClientID, PostingCodeID, Description, TransAcctID, ACH, PaymentType,
+-- UserID, BRImportID or 0, CostCenterID) -> the definition's options, one row per definition.
+CREATE OR REPLACE FUNCTION SaveBillingRecordOptions(p_ImportDefID integer, p_ClientID integer, p_PostingCodeID integer, p_Description varchar,
+                                                    p_TransAcctID integer, p_ACH boolean, p_PaymentType integer, p_UserID integer,
+                                                    p_BRImportID integer, p_CostCenterID integer)
+RETURNS integer LANGUAGE plpgsql AS $$
+DECLARE v_ID integer;
+BEGIN
+  UPDATE BillingRecordImportOptions SET ImportDefID = p_ImportDefID, ClientID = p_ClientID, PostingCodeID = p_PostingCodeID,
+         Description = p_Description, TransAcctID = p_TransAcctID, ACH = p_ACH, PaymentType = p_PaymentType,
+         CostCenterID = p_CostCenterID, ModifiedBy = p_UserID, LastModified = LOCALTIMESTAMP
+  WHERE BRImportID = p_BRImportID OR (COALESCE(p_BRImportID, 0) <= 0 AND ImportDefID = p_ImportDefID)
+  RETURNING BRImportID INTO v_ID;
+  IF v_ID IS NULL THEN
+    INSERT INTO BillingRecordImportOptions (ImportDefID, ClientID, PostingCodeID, Description, TransAcctID, ACH, PaymentType, CostCenterID,
+                                            ModifiedBy, LastModified)
+    VALUES (p_ImportDefID, p_ClientID, p_PostingCodeID, p_Description, p_TransAcctID, p_ACH, p_PaymentType, p_CostCenterID, p_UserID, LOCALTIMESTAMP)
+    RETURNING BRImportID INTO v_ID;
+  END IF;
+  RETURN v_ID;
+END $$;

@@ -86,3 +86,16 @@ ALTER TABLE BillingRuns ADD COLUMN IF NOT EXISTS RunDate timestamp;
 ALTER TABLE BillingRuns ADD COLUMN IF NOT EXISTS PostingDate timestamp;
 ALTER TABLE BillingRuns ADD COLUMN IF NOT EXISTS CreatedBy integer;
 ALTER TABLE BillingRecords ADD COLUMN IF NOT EXISTS UnitAccountID integer;
+
+-- The options a billing record import definition posts with (BillingRecordImportOptions).
+CREATE TABLE IF NOT EXISTS BillingRecordImportOptions (BRImportID serial PRIMARY KEY);
+ALTER TABLE BillingRecordImportOptions ADD COLUMN IF NOT EXISTS ImportDefID integer;
+ALTER TABLE BillingRecordImportOptions ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE BillingRecordImportOptions ADD COLUMN IF NOT EXISTS PostingCodeID integer;
+ALTER TABLE BillingRecordImportOptions ADD COLUMN IF NOT EXISTS Description varchar(255);
+ALTER TABLE BillingRecordImportOptions ADD COLUMN IF NOT EXISTS TransAcctID integer;
+ALTER TABLE BillingRecordImportOptions ADD COLUMN IF NOT EXISTS CostCenterID integer;
+ALTER TABLE BillingRecordImportOptions ADD COLUMN IF NOT EXISTS ACH boolean DEFAULT false;
+ALTER TABLE BillingRecordImportOptions ADD COLUMN IF NOT EXISTS PaymentType integer;
+ALTER TABLE BillingRecordImportOptions ADD COLUMN IF NOT EXISTS ModifiedBy integer;
+ALTER TABLE BillingRecordImportOptions ADD COLUMN IF NOT EXISTS LastModified timestamp;
