@@ -544,7 +544,7 @@ RETURNS integer LANGUAGE sql AS $$
   SELECT count(*)::integer FROM BillingRuns WHERE BillingRecordID = p_BillingRecordID AND PostingDate::date = p_PostingDate::date;
 $$;
 
--- frmBillingEntry, frmBilling: "EXEC LoadGroupsShortByClientID clientID" -> the client's groups (names and codes).
+-- frmBillingEntry, frmBilling, frmSelectARParameters: "EXEC LoadGroupsShortByClientID clientID" -> the client's groups (names and codes).
 CREATE OR REPLACE FUNCTION LoadGroupsShortByClientID(p_ClientID integer)
 RETURNS TABLE (GroupID integer, ClientID integer, GroupName varchar, GroupCode varchar, ParentID integer, ParentType integer, Inactive boolean)
 LANGUAGE sql AS $$

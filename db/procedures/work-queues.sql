@@ -520,12 +520,6 @@ LANGUAGE sql AS $$
   SELECT $2, s.UserID, $4 FROM AlertSubscriptions s WHERE s.AlertTypeID = $1 AND s.Enabled
 $$;
 
--- frmSelectARParameters: "EXEC [LoadGroupsShortByClientID] <ClientID>" -> the association's groups (GroupID, GroupName, ClientID).
-CREATE OR REPLACE FUNCTION LoadGroupsShortByClientID(p_ClientID integer) RETURNS TABLE (GroupID integer, GroupName varchar, ClientID integer)
-LANGUAGE sql STABLE AS $$
-  SELECT g.GroupID, g.GroupName::varchar, g.ClientID FROM Groups g WHERE g.ClientID = $1 AND NOT coalesce(g.IsDeleted, false) ORDER BY g.GroupName, g.GroupID
-$$;
-
 -- frmSelectARParameters: "EXEC [LoadAllUnitAccountsShortFromGroupID] <GroupID>" -> the group's accounts (UnitAccountID, AccountNumber).
 CREATE OR REPLACE FUNCTION LoadAllUnitAccountsShortFromGroupID(p_GroupID integer) RETURNS TABLE (UnitAccountID integer, AccountNumber varchar)
 LANGUAGE sql STABLE AS $$
