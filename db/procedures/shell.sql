@@ -848,3 +848,68 @@ CREATE OR REPLACE FUNCTION LoadSendLetterRecipients(GroupID integer, ClientID in
   ExpiredInsurance boolean, ExpiringInsurance boolean, ExpiringDays integer, ACHFilter integer, DistrictNumber varchar, UserID integer, ThirdParty boolean)
 RETURNS SETOF shell_RecipientRows
 LANGUAGE sql STABLE AS $$ SELECT * FROM LoadEmailAlertRecipients($1, $2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, $14, $15, $16, $17, $18) $$;
+
+-- ===== Web portal settings (frmCaliberWebClientWizard, CaliberWebSettingsWizardHelper) =====
+
+-- frmCaliberWebClientWizard: "EXEC [SaveCaliberWebSetting] clientID, use, userID" switches the client's web portal on or off.
+CREATE OR REPLACE FUNCTION SaveCaliberWebSetting(ClientID integer, UseCaliberWeb boolean, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Clients c SET UseCaliberWeb = $2 WHERE c.ClientID = $1
+$$;
+
+-- CaliberWebSettingsWizardHelper: LoadCaliberWebSettingsForContactGroup @ContactGroupID -> the group's portal sections.
+CREATE OR REPLACE FUNCTION LoadCaliberWebSettingsForContactGroup(ContactGroupID integer) RETURNS SETOF CaliberWebContactGroupSettings
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM CaliberWebContactGroupSettings s WHERE s.GroupID = $1 ORDER BY s.SettingID
+$$;
+
+-- ===== Company settings lists and logs =====
+
+-- frmManagementCompanySettings: [LoadLanguages] -> LanguageId, Name, ShowOrder, Available.
+CREATE OR REPLACE FUNCTION LoadLanguages() RETURNS TABLE (LanguageId integer, Name varchar, ShowOrder integer, Available boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT l.LanguageId, l.Name, l.ShowOrder, l.Available FROM Languages l ORDER BY l.ShowOrder, l.Name
+$$;
+
+-- Data.GroupCostCenters: "EXEC [LoadGroupCostCenters]" -> GroupID, CostCenterID of each group.
+CREATE OR REPLACE FUNCTION LoadGroupCostCenters() RETURNS TABLE (GroupID integer, CostCenterID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT g.GroupID, g.CostCenterID FROM Groups g WHERE NOT g.IsDeleted ORDER BY g.GroupID
+$$;
+
+-- frmMain (lockbox import): "EXEC [LoadUnitAccountDisplayNames] <ClientID>" -> UnitAccountID, DisplayName of the client's
+-- accounts (the primary contact's name).
+CREATE OR REPLACE FUNCTION LoadUnitAccountDisplayNames(ClientID integer) RETURNS TABLE (UnitAccountID integer, DisplayName text)
+LANGUAGE sql STABLE AS $$
+  SELECT a.UnitAccountID, (SELECT COALESCE(c.DisplayName, trim(COALESCE(c.FirstName, '') || ' ' || COALESCE(c.LastName, '')))
+                           FROM LinkContactToUnitAccount l JOIN Contacts c ON c.ContactID = l.ContactID
+                           WHERE l.UnitAccountID = a.UnitAccountID AND NOT l.IsDeleted ORDER BY l.IsPrimary DESC, c.ContactID LIMIT 1)::text
+  FROM UnitAccounts a WHERE a.ClientID = $1 AND NOT a.IsDeleted ORDER BY a.UnitAccountID
+$$;
+
+-- ErrorReporting.Functions: [InsertGeneralErrorLog] @RefType, @RefID, @ErrorMessage, @StackTrace, @AdditionalInfo, @UserID,
+-- @MachineName, @MachineUser records the error.
+CREATE OR REPLACE FUNCTION InsertGeneralErrorLog(RefType integer, RefID integer, ErrorMessage text, StackTrace text, AdditionalInfo text,
+  UserID integer, MachineName varchar, MachineUser varchar) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO GeneralErrorLog (RefType, RefID, ErrorMessage, StackTrace, AdditionalInfo, UserID, MachineName, MachineUser)
+  VALUES ($1, $2, $3, $4, $5, $6, $7, $8)
+$$;
+
+
+-- frmMgmtClientListing / frmBillingPreviewDX: "EXEC LoadClientsNew <DivisionID>, <ClientID>, <UserID>" -> the clients' rows
+-- (ClientID, ClientName, ParentType, ParentID, Inactive ...), all of them for 0, 0.
+CREATE OR REPLACE FUNCTION LoadClientsNew(DivisionID integer, ClientID integer, UserID integer) RETURNS SETOF Clients
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Clients c WHERE NOT c.IsDeleted AND ($1 = 0 OR c.DivisionID = $1) AND ($2 = 0 OR c.ClientID = $2) ORDER BY c.ClientName
+$$;
+
+-- frmSearch.LoadCustomFieldSearchTypes: "EXEC [LoadCFSearchTypes]" -> each search type with the custom fields under it
+-- (SearchTypeID, SearchTypeName, CFID, CFDisplayName, CFDataType; no data row: CFDataID, CFValue, RefID, RefType empty).
+CREATE OR REPLACE FUNCTION LoadCFSearchTypes()
+RETURNS TABLE (SearchTypeID integer, SearchTypeName varchar, CFID integer, CFDisplayName text, CFDataType integer, CFDataID integer, CFValue text,
+  RefID integer, RefType integer)
+LANGUAGE sql STABLE AS $$
+  SELECT s.ID, s.SearchTypeName, t.ID, t.CFDisplayName, t.CFDataType, NULL::integer, NULL::text, NULL::integer, NULL::integer
+  FROM CFSearchTypes s JOIN CFTypes t ON t.CFSearchTypeID = s.ID AND NOT t.IsDeleted WHERE NOT s.IsDeleted ORDER BY s.SearchTypeName, t.CFDisplayName
+$$;

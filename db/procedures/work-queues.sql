@@ -16,3 +16,820 @@ BEGIN
     INSERT INTO CCRs (ClientID, Code, Text, Comment, PageNumber, CreatedBy) VALUES ($2, $3, $4, $5, $6, $7) RETURNING CCRs.CCRID INTO NewID;
   END IF;
 END $$;
+
+-- frmNote.LoadNote: "EXEC LoadNote <NoteID>" -> the note with its author's and category's names.
+CREATE OR REPLACE FUNCTION LoadNote(p_NoteID integer)
+RETURNS TABLE (NoteID integer, RefType integer, RefID integer, Type integer, Note text, NoteDate timestamp,
+  InternalViewOnly boolean, BoardMembersOK boolean, AlertID integer, TaskID integer, CategoryID integer,
+  AuthorID integer, Author text, ModifiedByName varchar, Category varchar, DateCreated timestamp,
+  Recurring boolean, CreatedByName text)
+LANGUAGE sql STABLE AS $$
+  SELECT n.NoteID, n.RefType, n.RefID, n.Type, n.Note, n.NoteDate, n.InternalViewOnly, n.BoardMembersOK,
+         n.AlertID, n.TaskID, n.CategoryID, n.AuthorID, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')),
+         n.ModifiedByName, c.CategoryName::varchar, n.NoteDate, coalesce(n.Recurring, false),
+         trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, ''))
+  FROM Notes n
+  LEFT JOIN Employees e ON e.EmployeeID = n.AuthorID
+  LEFT JOIN NoteCategories c ON c.CategoryID = n.CategoryID
+  WHERE n.NoteID = $1 AND NOT n.IsDeleted
+$$;
+
+-- frmNote.LoadForm: "GetNoteInfo @NoteID" -> the client the note belongs to (through its client,
+-- unit or unit account) and a title (ClientID, TextInfo).
+CREATE OR REPLACE FUNCTION GetNoteInfo(p_NoteID integer)
+RETURNS TABLE (ClientID integer, TextInfo text)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(cl.ClientID, u.ClientID, ua.ClientID),
+         coalesce(cl.ClientName, '') ||
+         CASE WHEN ua.UnitAccountID IS NOT NULL THEN ' ' || coalesce(ua.AccountNumber, '')
+              WHEN u.UnitID IS NOT NULL THEN ' ' || coalesce(u.Address1, '') ELSE '' END
+  FROM Notes n
+  LEFT JOIN Units u ON n.RefType = 3 AND u.UnitID = n.RefID
+  LEFT JOIN UnitAccounts ua ON n.RefType = 13 AND ua.UnitAccountID = n.RefID
+  LEFT JOIN Clients cl ON cl.ClientID = CASE n.RefType WHEN 1 THEN n.RefID WHEN 3 THEN u.ClientID WHEN 13 THEN ua.ClientID END
+  WHERE n.NoteID = $1
+$$;
+
+-- frmAccountDocuments: "EXEC LoadAccountDocuments <UnitAccountID>" -> the documents of the account,
+-- of its unit and of their notes, each with its Source ("Unit", "Unit Account", "Unit Note", ...),
+-- Addendum and Recipient.
+CREATE OR REPLACE FUNCTION LoadAccountDocuments(p_UnitAccountID integer)
+RETURNS TABLE (Source text, Addendum text, Recipient text, DocumentID integer, ItemID integer, ItemType integer,
+  DocTitle varchar, UniqueName varchar, DocPath text, AddedBy varchar, Extension varchar, UploadDate timestamp,
+  DocType integer, DisplayOrder integer, DisplayOnWeb boolean)
+LANGUAGE sql STABLE AS $$
+  WITH refs AS (
+    SELECT 13 AS RefType, ua.UnitAccountID AS RefID, 'Unit Account'::text AS Src FROM UnitAccounts ua WHERE ua.UnitAccountID = $1
+    UNION ALL
+    SELECT 3, ua.UnitID, 'Unit' FROM UnitAccounts ua WHERE ua.UnitAccountID = $1 AND ua.UnitID IS NOT NULL
+  )
+  SELECT r.Src, ''::text, ''::text, d.DocumentID, d.ItemID, d.ItemType, d.DocTitle, d.UniqueName, d.DocPath, d.AddedBy,
+         d.Extension, d.UploadDate, d.DocType, d.DisplayOrder, d.DisplayOnWeb
+  FROM refs r JOIN Documents d ON d.ItemType = r.RefType AND d.ItemID = r.RefID AND NOT d.IsDeleted
+  UNION ALL
+  SELECT r.Src || ' Note', ''::text, ''::text, d.DocumentID, d.ItemID, d.ItemType, d.DocTitle, d.UniqueName, d.DocPath, d.AddedBy,
+         d.Extension, d.UploadDate, d.DocType, d.DisplayOrder, d.DisplayOnWeb
+  FROM refs r JOIN Notes n ON n.RefType = r.RefType AND n.RefID = r.RefID AND NOT n.IsDeleted
+  JOIN Documents d ON d.ItemType = 22 AND d.ItemID = n.NoteID AND NOT d.IsDeleted
+  ORDER BY 12 DESC, 4
+$$;
+
+-- frmDocuments.Save: "EXEC SaveWebDocRecord <DocID>, <ClientID>, <WebCategoryID>, 0" puts the document
+-- on the client's web portal in the category (a row of WebDocs, revived if it was withdrawn).
+CREATE OR REPLACE FUNCTION SaveWebDocRecord(p_DocID integer, p_ClientID integer, p_CategoryID integer, p_IsDeleted integer)
+RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE WebDocs w SET CategoryID = p_CategoryID, IsDeleted = (p_IsDeleted <> 0) WHERE w.DocID = p_DocID AND w.ClientID = p_ClientID;
+  IF NOT FOUND THEN
+    INSERT INTO WebDocs (DocID, ClientID, CategoryID, IsDeleted) VALUES (p_DocID, p_ClientID, p_CategoryID, p_IsDeleted <> 0);
+  END IF;
+END $$;
+
+-- The maintenance, violation and architectural viewers' logs: "EXEC [GetViewerLogNotes] <RefType>, <RefID>,
+-- <ShowNonBoardOK>" -> the item's notes (Note, NoteDate), oldest first; without ShowNonBoardOK only
+-- those the board may see.
+CREATE OR REPLACE FUNCTION GetViewerLogNotes(p_RefType integer, p_RefID integer, p_ShowNonBoardOK boolean)
+RETURNS TABLE (NoteID integer, Note text, NoteDate timestamp, BoardMembersOK boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT n.NoteID, n.Note, n.NoteDate, n.BoardMembersOK FROM Notes n
+  WHERE n.RefType = $1 AND n.RefID = $2 AND NOT n.IsDeleted AND ($3 OR coalesce(n.BoardMembersOK, false))
+  ORDER BY n.NoteDate, n.NoteID
+$$;
+
+-- frmEmailAlert: "EXEC CopyNoteForThisRecipient <NoteID>, <RefID>, <RefType>, <CategoryID>, <NoteType>"
+-- copies the saved e-mail note, with its attached documents, onto another recipient.
+CREATE OR REPLACE FUNCTION CopyNoteForThisRecipient(p_NoteID integer, p_RefID integer, p_RefType integer, p_CategoryID integer, p_NoteType integer)
+RETURNS void
+LANGUAGE plpgsql AS $$
+DECLARE v_new integer := nextval(pg_get_serial_sequence('notes', 'noteid'));
+BEGIN
+  INSERT INTO Notes SELECT (jsonb_populate_record(NULL::Notes, to_jsonb(n) || jsonb_build_object('noteid', v_new, 'refid', p_RefID,
+    'reftype', p_RefType, 'categoryid', p_CategoryID, 'type', p_NoteType))).* FROM Notes n WHERE n.NoteID = p_NoteID;
+  IF NOT FOUND THEN RETURN; END IF;
+  INSERT INTO Documents SELECT (jsonb_populate_record(NULL::Documents, to_jsonb(d) || jsonb_build_object(
+    'documentid', nextval(pg_get_serial_sequence('documents', 'documentid')), 'itemid', v_new))).*
+  FROM Documents d WHERE d.ItemType = 22 AND d.ItemID = p_NoteID AND NOT d.IsDeleted;
+END $$;
+
+-- frmDXDocumentArchive / frmDocumentArchiveX: "EXEC IsArchivePathValid '<folder>'" -> whether the folder
+-- exists on the data server (read as a scalar).
+CREATE OR REPLACE FUNCTION IsArchivePathValid(p_Folder varchar)
+RETURNS TABLE (b boolean)
+LANGUAGE sql AS $$
+  SELECT coalesce((SELECT s.isdir FROM pg_stat_file($1, true) s), false)
+$$;
+
+-- frmDocumentManagementSettings: "EXEC DM_MoveFilesToNewRootFolder '<old root>', '<new root>'" points the
+-- documents kept under the old root folder at the new one.
+CREATE OR REPLACE FUNCTION DM_MoveFilesToNewRootFolder(p_OldRoot varchar, p_NewRoot varchar)
+RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Documents SET DocPath = $2 || substr(DocPath, length($1) + 1)
+  WHERE $1 <> '' AND left(DocPath, length($1)) = $1
+$$;
+
+-- frmDocumentManagementSettings: "EXEC DM_SaveFilesToCaliberDB '<root>'" reads the documents kept as files
+-- (DocPath, under the root where it is relative) into their DocBLOB.
+CREATE OR REPLACE FUNCTION DM_SaveFilesToCaliberDB(p_Root varchar)
+RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Documents d SET DocBLOB = pg_read_binary_file(f.path, 0, f.size, true)
+  FROM (SELECT p.DocumentID, p.path, (pg_stat_file(p.path, true)).size AS size
+        FROM (SELECT x.DocumentID, CASE WHEN x.DocPath LIKE '/%' OR x.DocPath LIKE '_:%' THEN x.DocPath ELSE coalesce($1, '') || x.DocPath END AS path
+              FROM Documents x WHERE coalesce(x.DocPath, '') <> '' AND x.DocBLOB IS NULL AND NOT x.IsDeleted) p) f
+  WHERE d.DocumentID = f.DocumentID AND f.size IS NOT NULL
+$$;
+
+-- Daily tasks: the row GetTasks and GetSingleTask hand to Task(dr): the task, its category (with the
+-- viewing user's colour overrides) and its status.
+DROP TYPE IF EXISTS TaskRow CASCADE;
+CREATE TYPE TaskRow AS (TaskID integer, TaskName varchar, TaskDesc text, IsRecurring boolean, StartDate timestamp, EndDate timestamp,
+  AllDay boolean, ActiveDays varchar, GeneratePopup boolean, Source integer, RefType integer, RefID integer, ClientID integer,
+  CreatedByID integer, CreatedByName text, TaskIsDeleted boolean, TemplateTaskID integer, LastGenerated timestamp,
+  IsCompleted boolean, CompletedBy integer, DateCompleted timestamp, UntilCompleted boolean, TaskStatusID integer,
+  NextDisplayDate timestamp, DaySelection integer, DisplayStart timestamp, DisplayEnd timestamp, Frequency integer,
+  TypeID integer, TypeName varchar, TypeDesc varchar, SystemType boolean, TypeIsDeleted boolean, NameColor integer,
+  TextColor integer, BackgroundColor integer, OverrideNameColor integer, OverrideTextColor integer,
+  OverrideBackgroundColor integer, IsLocked boolean, IsDefault boolean, ShowInCaliber boolean,
+  StatusName varchar, StatusDesc varchar, IsCompleting boolean, IsDeleted boolean, IsSystem boolean);
+
+CREATE OR REPLACE FUNCTION TaskRows(p_ViewingAsID integer) RETURNS SETOF TaskRow
+LANGUAGE sql STABLE AS $$
+  SELECT t.TaskID, t.TaskName, t.TaskDesc, t.IsRecurring, t.StartDate, t.EndDate, t.AllDay, t.ActiveDays, t.GeneratePopup,
+         t.Source, t.RefType, t.RefID, t.ClientID, t.CreatedByID,
+         CASE WHEN coalesce(t.CreatedByID, 0) = 0 THEN 'Caliber' ELSE trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')) END,
+         t.IsDeleted, t.TemplateTaskID, t.LastGenerated, t.IsCompleted, t.CompletedBy, t.DateCompleted, t.UntilCompleted,
+         t.StatusID, t.NextDisplayDate, t.DaySelection, t.DisplayStart, t.DisplayEnd, t.Frequency,
+         coalesce(ty.TypeID, 0), ty.TypeName, ty.TypeDesc, coalesce(ty.SystemType, false), coalesce(ty.IsDeleted, false),
+         ty.NameColor, ty.TextColor, ty.BackgroundColor, o.TitleColor, o.BodyColor, o.BackgroundColor,
+         coalesce(ty.IsLocked, false), coalesce(ty.IsDefault, false), coalesce(ty.ShowInCaliber, true),
+         s.StatusName, s.StatusDesc, coalesce(s.IsCompleting, false), coalesce(s.IsDeleted, false), coalesce(s.IsSystem, false)
+  FROM Tasks t
+  LEFT JOIN Employees e ON e.EmployeeID = t.CreatedByID
+  LEFT JOIN TaskTypes ty ON ty.TypeID = t.TypeID
+  LEFT JOIN TaskTypeColorOverrides o ON o.TypeID = t.TypeID AND o.UserID = $1
+  LEFT JOIN TaskStatuses s ON s.TaskStatusID = t.StatusID
+$$;
+
+-- frmTaskViewer: "[GetTasks] @EmployeeID, @ViewingAsID, @StartDate" -> the tasks linked to the employee,
+-- not deleted (the viewer picks those of the date); templates before their copies.
+CREATE OR REPLACE FUNCTION GetTasks(p_EmployeeID integer, p_ViewingAsID integer, p_StartDate timestamp) RETURNS SETOF TaskRow
+LANGUAGE sql STABLE AS $$
+  SELECT r.* FROM TaskRows($2) r
+  WHERE NOT r.TaskIsDeleted AND EXISTS (SELECT 1 FROM TaskEmployeeLinks l WHERE l.TaskID = r.TaskID AND l.EmployeeID = $1)
+  ORDER BY r.TemplateTaskID, r.StartDate, r.TaskID
+$$;
+
+-- frmAlterTask: "[GetSingleTask] @TaskID, @ViewingAsID" -> that task (a series' template).
+CREATE OR REPLACE FUNCTION GetSingleTask(p_TaskID integer, p_ViewingAsID integer) RETURNS SETOF TaskRow
+LANGUAGE sql STABLE AS $$
+  SELECT r.* FROM TaskRows($2) r WHERE r.TaskID = $1
+$$;
+
+-- Task.Save: "[SaveTask]" (@NewID out) adds a task (TaskID 0) or changes it.
+CREATE OR REPLACE FUNCTION SaveTask(p_TaskID integer, p_TaskName varchar, p_TaskDesc varchar, p_TypeID integer, p_IsRecurring boolean,
+  p_StartDate timestamp, p_EndDate timestamp, p_AllDay boolean, p_ActiveDays varchar, p_GeneratePopup boolean, p_Source integer,
+  p_RefType integer, p_RefID integer, p_ClientID integer, p_UserID integer, p_IsDeleted boolean, p_TemplateTaskID integer,
+  p_LastGenerated timestamp, p_IsCompleted boolean, p_CompletedBy integer, p_DateCompleted timestamp, p_UntilCompleted boolean,
+  p_StatusID integer, p_DaySelection integer, p_NextDisplayDate timestamp, p_DisplayStart timestamp, p_DisplayEnd timestamp,
+  p_Frequency integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_TaskID, 0) > 0 THEN
+    UPDATE Tasks SET TaskName = p_TaskName, TaskDesc = p_TaskDesc, TypeID = p_TypeID, IsRecurring = coalesce(p_IsRecurring, false),
+      StartDate = p_StartDate, EndDate = p_EndDate, AllDay = coalesce(p_AllDay, false), ActiveDays = p_ActiveDays,
+      GeneratePopup = coalesce(p_GeneratePopup, false), Source = p_Source, RefType = p_RefType, RefID = p_RefID, ClientID = p_ClientID,
+      IsDeleted = coalesce(p_IsDeleted, false), TemplateTaskID = coalesce(p_TemplateTaskID, 0), LastGenerated = p_LastGenerated,
+      IsCompleted = coalesce(p_IsCompleted, false), CompletedBy = p_CompletedBy, DateCompleted = p_DateCompleted,
+      UntilCompleted = coalesce(p_UntilCompleted, false), StatusID = p_StatusID, DaySelection = p_DaySelection,
+      NextDisplayDate = p_NextDisplayDate, DisplayStart = p_DisplayStart, DisplayEnd = p_DisplayEnd, Frequency = p_Frequency
+    WHERE TaskID = p_TaskID;
+    NewID := p_TaskID;
+  ELSE
+    INSERT INTO Tasks (TaskName, TaskDesc, TypeID, IsRecurring, StartDate, EndDate, AllDay, ActiveDays, GeneratePopup, Source, RefType,
+      RefID, ClientID, CreatedByID, IsDeleted, TemplateTaskID, LastGenerated, IsCompleted, CompletedBy, DateCompleted, UntilCompleted,
+      StatusID, DaySelection, NextDisplayDate, DisplayStart, DisplayEnd, Frequency)
+    VALUES (p_TaskName, p_TaskDesc, p_TypeID, coalesce(p_IsRecurring, false), p_StartDate, p_EndDate, coalesce(p_AllDay, false),
+      p_ActiveDays, coalesce(p_GeneratePopup, false), p_Source, p_RefType, p_RefID, p_ClientID, p_UserID, coalesce(p_IsDeleted, false),
+      coalesce(p_TemplateTaskID, 0), p_LastGenerated, coalesce(p_IsCompleted, false), p_CompletedBy, p_DateCompleted,
+      coalesce(p_UntilCompleted, false), p_StatusID, p_DaySelection, p_NextDisplayDate, p_DisplayStart, p_DisplayEnd, p_Frequency)
+    RETURNING TaskID INTO NewID;
+  END IF;
+END $$;
+
+-- Task.SaveLinks: "EXEC [DeleteTaskEmployeeLinks] <TaskID>" drops the task's employee links before they are written again.
+CREATE OR REPLACE FUNCTION DeleteTaskEmployeeLinks(p_TaskID integer) RETURNS void
+LANGUAGE sql AS $$ DELETE FROM TaskEmployeeLinks WHERE TaskID = $1 $$;
+
+-- Task.SaveLinks: "EXEC [CreateTaskEmployeeLink] <TaskID>, <EmployeeID>" shows the task to the employee.
+CREATE OR REPLACE FUNCTION CreateTaskEmployeeLink(p_TaskID integer, p_EmployeeID integer) RETURNS void
+LANGUAGE sql AS $$ INSERT INTO TaskEmployeeLinks (TaskID, EmployeeID) VALUES ($1, $2) $$;
+
+-- Task.LoadLinks: "EXEC [GetTaskLinkedEmployees] <TaskID>" -> EmployeeID of each link.
+CREATE OR REPLACE FUNCTION GetTaskLinkedEmployees(p_TaskID integer) RETURNS TABLE (EmployeeID integer)
+LANGUAGE sql STABLE AS $$ SELECT l.EmployeeID FROM TaskEmployeeLinks l WHERE l.TaskID = $1 ORDER BY l.LinkID $$;
+
+-- Task.GetEmployeeName: "EXEC [GetEmployeeName] <EmployeeID>" -> Name.
+CREATE OR REPLACE FUNCTION GetEmployeeName(p_EmployeeID integer) RETURNS TABLE (Name text)
+LANGUAGE sql STABLE AS $$
+  SELECT trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')) FROM Employees e WHERE e.EmployeeID = $1
+$$;
+
+-- frmTaskViewer: "[DeleteTaskSeries] @TemplateID, @UserID" deletes a recurring task's template and its copies.
+CREATE OR REPLACE FUNCTION DeleteTaskSeries(p_TemplateID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$ UPDATE Tasks SET IsDeleted = true WHERE TaskID = $1 OR TemplateTaskID = $1 $$;
+
+-- frmAlterTask / frmTaskViewer: "[GetTaskStatuses]" -> the statuses not deleted.
+CREATE OR REPLACE FUNCTION GetTaskStatuses() RETURNS SETOF TaskStatuses
+LANGUAGE sql STABLE AS $$ SELECT * FROM TaskStatuses s WHERE NOT s.IsDeleted ORDER BY s.TaskStatusID $$;
+
+-- TaskStatus.Save: "[SaveTaskStatus]" (@NewID out) adds or changes a status.
+CREATE OR REPLACE FUNCTION SaveTaskStatus(p_TaskStatusID integer, p_StatusName varchar, p_StatusDesc varchar, p_IsCompleting boolean,
+  p_IsDeleted boolean, p_IsSystem boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_TaskStatusID, 0) > 0 THEN
+    UPDATE TaskStatuses SET StatusName = p_StatusName, StatusDesc = p_StatusDesc, IsCompleting = coalesce(p_IsCompleting, false),
+      IsDeleted = coalesce(p_IsDeleted, false), IsSystem = coalesce(p_IsSystem, false) WHERE TaskStatusID = p_TaskStatusID;
+    NewID := p_TaskStatusID;
+  ELSE
+    INSERT INTO TaskStatuses (StatusName, StatusDesc, IsCompleting, IsDeleted, IsSystem, CreatedBy)
+    VALUES (p_StatusName, p_StatusDesc, coalesce(p_IsCompleting, false), coalesce(p_IsDeleted, false), coalesce(p_IsSystem, false), p_UserID)
+    RETURNING TaskStatusID INTO NewID;
+  END IF;
+END $$;
+
+-- frmAlterTask / frmTaskTypeList: "[GetTaskTypes] @UserID" -> the categories not deleted, with the user's colour overrides.
+CREATE OR REPLACE FUNCTION GetTaskTypes(p_UserID integer)
+RETURNS TABLE (TypeID integer, TypeName varchar, TypeDesc varchar, SystemType boolean, IsDeleted boolean, NameColor integer,
+  TextColor integer, BackgroundColor integer, OverrideNameColor integer, OverrideTextColor integer, OverrideBackgroundColor integer,
+  IsLocked boolean, IsDefault boolean, ShowInCaliber boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT t.TypeID, t.TypeName, t.TypeDesc, t.SystemType, t.IsDeleted, t.NameColor, t.TextColor, t.BackgroundColor,
+         o.TitleColor, o.BodyColor, o.BackgroundColor, t.IsLocked, t.IsDefault, t.ShowInCaliber
+  FROM TaskTypes t LEFT JOIN TaskTypeColorOverrides o ON o.TypeID = t.TypeID AND o.UserID = $1
+  WHERE NOT t.IsDeleted ORDER BY t.TypeName, t.TypeID
+$$;
+
+-- TaskType.Save: "[SaveTaskType]" (@NewID out) adds or changes a category.
+CREATE OR REPLACE FUNCTION SaveTaskType(p_TypeID integer, p_TypeName varchar, p_TypeDesc varchar, p_SystemType boolean, p_IsDeleted boolean,
+  p_UserID integer, p_NameColor integer, p_TextColor integer, p_BackgroundColor integer, p_IsDefault boolean, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_TypeID, 0) > 0 THEN
+    UPDATE TaskTypes SET TypeName = p_TypeName, TypeDesc = p_TypeDesc, SystemType = coalesce(p_SystemType, false),
+      IsDeleted = coalesce(p_IsDeleted, false), NameColor = p_NameColor, TextColor = p_TextColor, BackgroundColor = p_BackgroundColor,
+      IsDefault = coalesce(p_IsDefault, false) WHERE TypeID = p_TypeID;
+    NewID := p_TypeID;
+  ELSE
+    INSERT INTO TaskTypes (TypeName, TypeDesc, SystemType, IsDeleted, NameColor, TextColor, BackgroundColor, IsDefault, CreatedBy)
+    VALUES (p_TypeName, p_TypeDesc, coalesce(p_SystemType, false), coalesce(p_IsDeleted, false), p_NameColor, p_TextColor,
+      p_BackgroundColor, coalesce(p_IsDefault, false), p_UserID)
+    RETURNING TypeID INTO NewID;
+  END IF;
+END $$;
+
+-- frmColorPicker: "[SaveTaskColorOverride] @UserID, @TypeID, @InsertOverride, @TitleColor, @BodyColor, @BackgroundColor"
+-- changes the user's colours for the category; a missing row is added only with @InsertOverride.
+CREATE OR REPLACE FUNCTION SaveTaskColorOverride(p_UserID integer, p_TypeID integer, p_InsertOverride boolean, p_TitleColor integer,
+  p_BodyColor integer, p_BackgroundColor integer) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE TaskTypeColorOverrides SET TitleColor = p_TitleColor, BodyColor = p_BodyColor, BackgroundColor = p_BackgroundColor
+  WHERE UserID = p_UserID AND TypeID = p_TypeID;
+  IF NOT FOUND AND p_InsertOverride THEN
+    INSERT INTO TaskTypeColorOverrides (UserID, TypeID, TitleColor, BodyColor, BackgroundColor)
+    VALUES (p_UserID, p_TypeID, p_TitleColor, p_BodyColor, p_BackgroundColor);
+  END IF;
+END $$;
+
+-- frmTaskViewer: "[LoadTaskSettings] @UserID" -> the user's task-panel settings.
+CREATE OR REPLACE FUNCTION LoadTaskSettings(p_UserID integer) RETURNS SETOF TaskSettings
+LANGUAGE sql STABLE AS $$ SELECT * FROM TaskSettings s WHERE s.UserID = $1 AND NOT s.IsDeleted ORDER BY s.SettingID $$;
+
+-- TaskSettings.Save: "[SaveTaskSettings]" (@NewID out) adds or changes the user's settings.
+CREATE OR REPLACE FUNCTION SaveTaskSettings(p_SettingID integer, p_UserID integer, p_DisplayMilitary boolean, p_AutoRefresh boolean,
+  p_AutoScroll boolean, p_DayStartHour integer, p_DayStartMinute integer, p_DayEndHour integer, p_DayEndMinute integer,
+  p_HideTimeMessage boolean, p_IsDeleted boolean, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_SettingID, 0) > 0 THEN
+    UPDATE TaskSettings SET UserID = p_UserID, MilitaryTime = coalesce(p_DisplayMilitary, false), AutoRefresh = coalesce(p_AutoRefresh, false),
+      AutoScroll = coalesce(p_AutoScroll, false), DayStartHour = p_DayStartHour, DayStartMinute = p_DayStartMinute,
+      DayEndHour = p_DayEndHour, DayEndMinute = p_DayEndMinute, HideTimeMessage = coalesce(p_HideTimeMessage, false),
+      IsDeleted = coalesce(p_IsDeleted, false) WHERE SettingID = p_SettingID;
+    NewID := p_SettingID;
+  ELSE
+    INSERT INTO TaskSettings (UserID, MilitaryTime, AutoRefresh, AutoScroll, DayStartHour, DayStartMinute, DayEndHour, DayEndMinute,
+      HideTimeMessage, IsDeleted)
+    VALUES (p_UserID, coalesce(p_DisplayMilitary, false), coalesce(p_AutoRefresh, false), coalesce(p_AutoScroll, false), p_DayStartHour,
+      p_DayStartMinute, p_DayEndHour, p_DayEndMinute, coalesce(p_HideTimeMessage, false), coalesce(p_IsDeleted, false))
+    RETURNING SettingID INTO NewID;
+  END IF;
+END $$;
+
+-- Alert.SaveAlert: "[SaveAlertNew]" (@NewAlertID out) stores a new alert.
+CREATE OR REPLACE FUNCTION SaveAlertNew(p_AlertType integer, p_AlertText text, p_AlertDate timestamp, p_UserID integer, p_TaskID integer,
+  p_SourceID integer, p_SourceReportID integer, p_SourceType integer, p_ClientID integer, p_NoteRefType integer, p_AlertHTML text,
+  OUT NewAlertID integer)
+LANGUAGE sql AS $$
+  INSERT INTO Alerts (AlertType, AlertText, AlertDate, CreatedBy, TaskID, SourceID, SourceReportID, SourceType, ClientID, RefType, AlertHTML)
+  VALUES ($1, $2, coalesce($3, now()::timestamp), $4, $5, $6, $7, $8, $9, $10, $11) RETURNING AlertID
+$$;
+
+-- frmSendMessage / AlertEngine: "[CreateAlertSubscription] <UserID>, <AlertID>, <DisplayOn or NULL>" hands the alert
+-- to the user, shown from DisplayOn (now when NULL).
+CREATE OR REPLACE FUNCTION CreateAlertSubscription(p_UserID integer, p_AlertID integer, p_DisplayOn timestamp) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO AlertLinks (AlertID, UserID, DisplayOn) VALUES ($2, $1, $3)
+$$;
+
+-- AlertEngine.CreateAlertMessageLinks: "[CreateAlertMessageLink] @UserType, @UserID, @AlertID" hands the alert to the user.
+CREATE OR REPLACE FUNCTION CreateAlertMessageLink(p_UserType integer, p_UserID integer, p_AlertID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO AlertLinks (AlertID, UserID, UserType) VALUES ($3, $2, $1)
+$$;
+
+-- frmAlerts: "[GetNewUserAlerts] @UserID, @LastAlertDate" -> the user's alerts not handled whose display time has come.
+CREATE OR REPLACE FUNCTION GetNewUserAlerts(p_UserID integer, p_LastAlertDate timestamp)
+RETURNS TABLE (AlertID integer, AlertType integer, AlertText text, AlertDate timestamp, SourceId integer, TaskID integer,
+  SourceReportID integer, SourceType integer, IsDisplayed boolean, ClientID integer, RefType integer, DisplayOn timestamp, AlertHTML text)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AlertID, a.AlertType, a.AlertText, a.AlertDate, a.SourceID, a.TaskID, a.SourceReportID, a.SourceType, l.IsDisplayed,
+         a.ClientID, a.RefType, l.DisplayOn, a.AlertHTML
+  FROM AlertLinks l JOIN Alerts a ON a.AlertID = l.AlertID
+  WHERE l.UserID = $1 AND NOT l.Handled AND coalesce(l.DisplayOn, a.AlertDate, now()::timestamp) <= now()::timestamp
+  ORDER BY a.AlertDate, a.AlertID
+$$;
+
+-- frmAlerts: "[SetAlertLinkHandled] @AlertID, @UserID" marks the user's alert handled.
+CREATE OR REPLACE FUNCTION SetAlertLinkHandled(p_AlertID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE AlertLinks SET Handled = true, HandledDate = now()::timestamp WHERE AlertID = $1 AND UserID = $2
+$$;
+
+-- frmAlerts / frmSendMessage: "EXEC [GetServerDateTime]" -> the server's time (read as a scalar, d).
+CREATE OR REPLACE FUNCTION GetServerDateTime() RETURNS TABLE (d timestamp)
+LANGUAGE sql STABLE AS $$ SELECT now()::timestamp $$;
+
+-- The alert toolbox's "go to" captions (frmAlerts) and the architectural letters: the address of a home
+-- (Address1, Number).
+CREATE OR REPLACE FUNCTION GetUnitAddressForAlertNotification(p_UnitID integer) RETURNS TABLE (Address1 varchar, Number varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT u.Address1::varchar, u.UnitNumber::varchar FROM Units u WHERE u.UnitID = $1
+$$;
+
+-- frmAlerts: "[GetViolationNumberFromViolationID] @ViolationID" -> the violation's number (scalar).
+CREATE OR REPLACE FUNCTION GetViolationNumberFromViolationID(p_ViolationID integer) RETURNS TABLE (ViolationNumber varchar)
+LANGUAGE sql STABLE AS $$ SELECT v.ViolationNumber::varchar FROM Violations v WHERE v.ViolationID = $1 $$;
+
+-- frmAlerts: "[GetWorkOrderNumberFromProblemID] @ProblemID" -> the work order's number (scalar).
+CREATE OR REPLACE FUNCTION GetWorkOrderNumberFromProblemID(p_ProblemID integer) RETURNS TABLE (WorkOrderNumber varchar)
+LANGUAGE sql STABLE AS $$ SELECT p.WorkOrderNumber::varchar FROM MaintenanceProblems p WHERE p.ProblemID = $1 $$;
+
+-- frmAlerts: "[GetAccountNumberFromUnitAccountID] @UnitAccountID" -> the account number (scalar).
+CREATE OR REPLACE FUNCTION GetAccountNumberFromUnitAccountID(p_UnitAccountID integer) RETURNS TABLE (AccountNumber varchar)
+LANGUAGE sql STABLE AS $$ SELECT ua.AccountNumber::varchar FROM UnitAccounts ua WHERE ua.UnitAccountID = $1 $$;
+
+-- frmAlerts: "[GetCompanyNameFromVendorID] @VendorID" -> the vendor's company name (scalar).
+CREATE OR REPLACE FUNCTION GetCompanyNameFromVendorID(p_VendorID integer) RETURNS TABLE (CompanyName varchar)
+LANGUAGE sql STABLE AS $$ SELECT coalesce(v.CompanyName, v.VendorName)::varchar FROM Vendors v WHERE v.VendorID = $1 $$;
+
+-- frmAlerts: "[GetInvoiceNumberFromInvoiceID] @InvoiceID" -> the invoice number (scalar).
+CREATE OR REPLACE FUNCTION GetInvoiceNumberFromInvoiceID(p_InvoiceID integer) RETURNS TABLE (InvoiceNumber varchar)
+LANGUAGE sql STABLE AS $$ SELECT i.InvoiceNumber::varchar FROM Invoices i WHERE i.InvoiceID = $1 $$;
+
+-- frmAlerts: "[GetClientContactNameFromClientContactID] @ClientContactID" -> the contact's name (scalar).
+CREATE OR REPLACE FUNCTION GetClientContactNameFromClientContactID(p_ClientContactID integer) RETURNS TABLE (Name varchar)
+LANGUAGE sql STABLE AS $$ SELECT c.Name::varchar FROM ClientContacts c WHERE c.ClientContactID = $1 $$;
+
+-- frmAlerts: "[GetAccountNumberFromDelinquencyID] @DelinquencyID" -> the delinquent account's number (scalar).
+CREATE OR REPLACE FUNCTION GetAccountNumberFromDelinquencyID(p_DelinquencyID integer) RETURNS TABLE (AccountNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT ua.AccountNumber::varchar FROM Delinquencies d JOIN UnitAccounts ua ON ua.UnitAccountID = d.UnitAccountID WHERE d.DelinquencyID = $1
+$$;
+
+-- frmAlerts: "[GetArchitecturalInfoForAlertNotifications] @ArchitecturalID" -> the address of the request's home
+-- (Address1, Number).
+CREATE OR REPLACE FUNCTION GetArchitecturalInfoForAlertNotifications(p_ArchitecturalID integer) RETURNS TABLE (Address1 varchar, Number varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT u.Address1::varchar, u.UnitNumber::varchar FROM ArchitecturalItems a JOIN Units u ON u.UnitID = a.UnitID WHERE a.ArchitecturalID = $1
+$$;
+
+-- frmAltHistory: "EXEC [GetAlertHistory] <UserID>, <filter>" -> two tables, handed over as cursors (the stand-in
+-- reads them as the procedure's result sets): the user's alerts of the period (filter 0-3: the past 3, 6, 9,
+-- 12 months; 4: all) and, by AlertID, the user's link to each (shown, handled, reminder).
+CREATE OR REPLACE FUNCTION GetAlertHistory(p_UserID integer, p_Filter integer)
+RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+DECLARE v_from timestamp := CASE WHEN p_Filter BETWEEN 0 AND 3 THEN now()::timestamp - make_interval(months => 3 * (p_Filter + 1)) ELSE '-infinity'::timestamp END;
+BEGIN
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'getalerthistory_alerts') THEN EXECUTE 'CLOSE getalerthistory_alerts'; END IF;
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'getalerthistory_links') THEN EXECUTE 'CLOSE getalerthistory_links'; END IF;
+  EXECUTE 'DECLARE getalerthistory_alerts CURSOR WITH HOLD FOR
+    SELECT a.AlertID, a.AlertType, a.AlertDate, a.AlertText, a.SourceID, a.SourceType, a.ClientID FROM Alerts a
+    WHERE a.AlertDate >= $2 AND EXISTS (SELECT 1 FROM AlertLinks l WHERE l.AlertID = a.AlertID AND l.UserID = $1)
+    ORDER BY a.AlertDate DESC, a.AlertID DESC' USING p_UserID, v_from;
+  EXECUTE 'DECLARE getalerthistory_links CURSOR WITH HOLD FOR
+    SELECT l.AlertID, l.IsDisplayed, l.Handled, l.HandledDate, l.DisplayOn FROM AlertLinks l JOIN Alerts a ON a.AlertID = l.AlertID
+    WHERE l.UserID = $1 AND a.AlertDate >= $2 ORDER BY l.AlertID' USING p_UserID, v_from;
+  RETURN NEXT 'getalerthistory_alerts';
+  RETURN NEXT 'getalerthistory_links';
+END $$;
+
+-- frmAlertSubscriptions / frmConfigureAlerts: "EXEC [LoadStaticAlertTypes]" -> the static alert kinds.
+CREATE OR REPLACE FUNCTION LoadStaticAlertTypes() RETURNS TABLE (ID integer, AlertTypeID integer, AlertTypeText text, Enabled boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT t.ID, t.AlertTypeID, t.AlertTypeText, t.Enabled FROM AlertTypes t WHERE t.IsStatic AND NOT t.IsDeleted ORDER BY t.AlertTypeText, t.ID
+$$;
+
+-- frmAlertSubscriptions / frmConfigureAlerts: "EXEC [LoadAllAlertTypes]" -> the configured alert kinds.
+CREATE OR REPLACE FUNCTION LoadAllAlertTypes() RETURNS TABLE (ID integer, AlertTypeID integer, AlertTypeText text, DisplayName text, Enabled boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT t.ID, t.AlertTypeID, t.AlertTypeText, t.DisplayName, t.Enabled FROM AlertTypes t WHERE NOT t.IsStatic AND NOT t.IsDeleted
+  ORDER BY t.AlertTypeID, t.ID
+$$;
+
+-- frmAlertSubscriptions: "EXEC [LoadUserSubscriptions] <UserID>" -> the alert kinds (AlertTypeID = AlertTypes.ID) the user takes.
+CREATE OR REPLACE FUNCTION LoadUserSubscriptions(p_UserID integer) RETURNS TABLE (SubscriptionID integer, AlertTypeID integer, UserID integer, Enabled boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT s.SubscriptionID, s.AlertTypeID, s.UserID, s.Enabled FROM AlertSubscriptions s WHERE s.UserID = $1 AND s.Enabled
+$$;
+
+-- frmAlertSubscriptions / frmConfigureAlerts: "EXEC [LoadAllAlertParams]" -> every alert kind's settings.
+CREATE OR REPLACE FUNCTION LoadAllAlertParams() RETURNS SETOF AlertParameters
+LANGUAGE sql STABLE AS $$ SELECT * FROM AlertParameters p ORDER BY p.AlertTypeID, p.AlertParameterID $$;
+
+-- frmAlertSubscriptions.UpdateSubscription: "SaveAlertSubscription @AlertTypeID, @SubscriptionUserID, @Enabled, @UserID"
+-- switches the user's subscription to the alert kind on or off.
+CREATE OR REPLACE FUNCTION SaveAlertSubscription(p_AlertTypeID integer, p_SubscriptionUserID integer, p_Enabled boolean, p_UserID integer) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE AlertSubscriptions SET Enabled = coalesce(p_Enabled, false), ModifiedBy = p_UserID WHERE AlertTypeID = p_AlertTypeID AND UserID = p_SubscriptionUserID;
+  IF NOT FOUND THEN
+    INSERT INTO AlertSubscriptions (AlertTypeID, UserID, Enabled, ModifiedBy) VALUES (p_AlertTypeID, p_SubscriptionUserID, coalesce(p_Enabled, false), p_UserID);
+  END IF;
+END $$;
+
+-- AlertEvent.Save: "SaveAlertType" (@NewID out) adds (AlertID 0) or changes an alert kind.
+CREATE OR REPLACE FUNCTION SaveAlertType(p_AlertID integer, p_AlertTypeID integer, p_AlertTypeText text, p_UserID integer, p_DisplayName text, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_AlertID, 0) > 0 THEN
+    UPDATE AlertTypes SET AlertTypeID = p_AlertTypeID, AlertTypeText = p_AlertTypeText, DisplayName = p_DisplayName WHERE ID = p_AlertID;
+    NewID := p_AlertID;
+  ELSE
+    INSERT INTO AlertTypes (AlertTypeID, AlertTypeText, DisplayName, CreatedBy) VALUES (p_AlertTypeID, p_AlertTypeText, p_DisplayName, p_UserID)
+    RETURNING ID INTO NewID;
+  END IF;
+END $$;
+
+-- AlertEvent.SaveAlertParam: "SaveAlertParameter" stores one setting of the alert kind (its old settings are
+-- deleted by frmConfigureAlerts first).
+CREATE OR REPLACE FUNCTION SaveAlertParameter(p_AlertTypeID integer, p_AlertParameterType integer, p_AlertParameterName text,
+  p_AlertParameterValue text, p_Display boolean, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO AlertParameters (AlertTypeID, AlertParameterType, AlertParameterName, AlertParameterValue, Display, CreatedBy)
+  VALUES ($1, $2, $3, $4, coalesce($5, false), $6)
+$$;
+
+-- StaticAlertType.Save: "UpdateStaticAlert" (@NewID out) switches a static alert kind on or off, adding it when new.
+CREATE OR REPLACE FUNCTION UpdateStaticAlert(p_AlertID integer, p_AlertTypeID integer, p_AlertTypeText text, p_Enabled boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_AlertID, 0) > 0 THEN
+    UPDATE AlertTypes SET AlertTypeID = p_AlertTypeID, AlertTypeText = p_AlertTypeText, Enabled = coalesce(p_Enabled, false) WHERE ID = p_AlertID;
+    NewID := p_AlertID;
+  ELSE
+    INSERT INTO AlertTypes (AlertTypeID, AlertTypeText, Enabled, IsStatic, CreatedBy) VALUES (p_AlertTypeID, p_AlertTypeText, coalesce(p_Enabled, false), true, p_UserID)
+    RETURNING ID INTO NewID;
+  END IF;
+END $$;
+
+-- AlertEngine: "EXEC [GetAlertIDByType] <event type>, <enabled>" -> the alert kind of the event (scalar; the first).
+CREATE OR REPLACE FUNCTION GetAlertIDByType(p_AlertTypeID integer, p_Enabled boolean) RETURNS TABLE (ID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT t.ID FROM AlertTypes t WHERE t.AlertTypeID = $1 AND NOT t.IsDeleted AND (NOT $2 OR t.Enabled) ORDER BY t.IsStatic DESC, t.ID LIMIT 1
+$$;
+
+-- AlertEngine: "[CreateSubscriptions] <AlertTypeID>, <AlertID>, <ClientID>, <DisplayOn or NULL>" hands the alert to every
+-- user subscribed to its alert kind.
+CREATE OR REPLACE FUNCTION CreateSubscriptions(p_AlertTypeID integer, p_AlertID integer, p_ClientID integer, p_DisplayOn timestamp) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO AlertLinks (AlertID, UserID, DisplayOn)
+  SELECT $2, s.UserID, $4 FROM AlertSubscriptions s WHERE s.AlertTypeID = $1 AND s.Enabled
+$$;
+
+-- frmSelectARParameters: "EXEC [LoadAllUnitAccountsShortFromGroupID] <GroupID>" -> the group's accounts (UnitAccountID, AccountNumber).
+CREATE OR REPLACE FUNCTION LoadAllUnitAccountsShortFromGroupID(p_GroupID integer) RETURNS TABLE (UnitAccountID integer, AccountNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT ua.UnitAccountID, ua.AccountNumber::varchar FROM UnitAccounts ua LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  WHERE coalesce(ua.GroupID, u.GroupID) = $1 AND NOT ua.IsDeleted ORDER BY ua.AccountNumber
+$$;
+
+-- frmSelectAPParameters: "EXEC [LoadVendorsForAlertParamsShort]" -> the vendors (VendorID, VendorName).
+CREATE OR REPLACE FUNCTION LoadVendorsForAlertParamsShort() RETURNS TABLE (VendorID integer, VendorName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT v.VendorID, coalesce(v.VendorName, v.CompanyName)::varchar FROM Vendors v WHERE NOT v.IsDeleted ORDER BY 2
+$$;
+
+-- frmSelectAPParameters: "EXEC [LoadOtherPayeesForAlertParams]" -> the other payees (PayeeID, PayeeName).
+CREATE OR REPLACE FUNCTION LoadOtherPayeesForAlertParams() RETURNS TABLE (PayeeID integer, PayeeName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT p.PayeeID, p.PayeeName::varchar FROM OtherPayees p WHERE NOT p.IsDeleted ORDER BY p.PayeeName
+$$;
+
+-- frmProcesses: "EXEC ARC_LoadProcesses" -> the master architectural processes (ProcessID, Name).
+CREATE OR REPLACE FUNCTION ARC_LoadProcesses() RETURNS SETOF ARC_Processes
+LANGUAGE sql STABLE AS $$ SELECT * FROM ARC_Processes p WHERE NOT p.IsDeleted ORDER BY p.Name, p.ProcessID $$;
+
+-- ARCProcessX.Save: "ARC_SaveProcess @ProcessID, @Name, @UserID" (@NewID out) adds or renames a process.
+CREATE OR REPLACE FUNCTION ARC_SaveProcess(p_ProcessID integer, p_Name varchar, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_ProcessID, 0) > 0 THEN
+    UPDATE ARC_Processes SET Name = p_Name, LastModified = now()::timestamp, ModifiedBy = p_UserID WHERE ProcessID = p_ProcessID;
+    NewID := p_ProcessID;
+  ELSE
+    INSERT INTO ARC_Processes (Name, CreatedBy) VALUES (p_Name, p_UserID) RETURNING ProcessID INTO NewID;
+  END IF;
+END $$;
+
+-- frmProcesses / frmStageFee: "EXEC ARC_LoadSubmissionTypes" -> the submission kinds (ID, SubmissionType, Description).
+CREATE OR REPLACE FUNCTION ARC_LoadSubmissionTypes() RETURNS SETOF ARC_SubmissionTypes
+LANGUAGE sql STABLE AS $$ SELECT * FROM ARC_SubmissionTypes t WHERE NOT t.IsDeleted ORDER BY t.SubmissionType, t.ID $$;
+
+-- ARCProcessX.LoadStages: "EXEC ARC_LoadStagesForProcess <ProcessID>" -> the process's stages.
+CREATE OR REPLACE FUNCTION ARC_LoadStagesForProcess(p_ProcessID integer) RETURNS SETOF ARC_Stages
+LANGUAGE sql STABLE AS $$ SELECT * FROM ARC_Stages s WHERE s.ProcessID = $1 AND NOT s.IsDeleted ORDER BY s.StageID $$;
+
+-- Stage.Save: "ARC_SaveStage" (@NewID out) adds or changes a stage; the e-mail and letter "on completion"
+-- flags are the stage's ...OnDeparture columns.
+CREATE OR REPLACE FUNCTION ARC_SaveStage(p_StageID integer, p_ProcessID integer, p_Name varchar, p_Code varchar, p_StatusText varchar,
+  p_StageType integer, p_ResponsibleParty integer, p_SendEmail boolean, p_EmailOnArrival boolean, p_EmailOnCompletion boolean,
+  p_SendLetter boolean, p_LetterOnArrival boolean, p_LetterOnCompletion boolean, p_CriticalPath boolean, p_Instructions text,
+  p_InternalNotes text, p_BoardOK boolean, p_MgmtCoApproval boolean, p_BoardApproval boolean, p_BoardVoting boolean,
+  p_ARCApproval boolean, p_ARCVoting boolean, p_Duration integer, p_ExpiryAction integer, p_ApproveNextStageID integer,
+  p_RejectNextStageID integer, p_OtherStages text, p_SendExpiryWarnings boolean, p_Warning1 boolean, p_Warning1Days integer,
+  p_Warning2 boolean, p_Warning2Days integer, p_Warning3 boolean, p_Warning3Days integer, p_AllowHold boolean,
+  p_DefaultStatusID integer, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_StageID, 0) <= 0 THEN
+    INSERT INTO ARC_Stages (ProcessID, CreatedBy) VALUES (p_ProcessID, p_UserID) RETURNING StageID INTO NewID;
+  ELSE
+    NewID := p_StageID;
+  END IF;
+  UPDATE ARC_Stages SET ProcessID = p_ProcessID, Name = p_Name, Code = p_Code, StatusText = p_StatusText, StageType = p_StageType,
+    ResponsibleParty = p_ResponsibleParty, SendEmail = coalesce(p_SendEmail, false), EmailOnArrival = coalesce(p_EmailOnArrival, false),
+    EmailOnDeparture = coalesce(p_EmailOnCompletion, false), SendLetter = coalesce(p_SendLetter, false),
+    LetterOnArrival = coalesce(p_LetterOnArrival, false), LetterOnDeparture = coalesce(p_LetterOnCompletion, false),
+    CriticalPath = coalesce(p_CriticalPath, false), Instructions = p_Instructions, InternalNotes = p_InternalNotes,
+    BoardOK = coalesce(p_BoardOK, false), MgmtCoApproval = coalesce(p_MgmtCoApproval, false), BoardApproval = coalesce(p_BoardApproval, false),
+    BoardVoting = coalesce(p_BoardVoting, false), ARCApproval = coalesce(p_ARCApproval, false), ARCVoting = coalesce(p_ARCVoting, false),
+    Duration = p_Duration, ExpiryAction = p_ExpiryAction, ApproveNextStageID = p_ApproveNextStageID, RejectNextStageID = p_RejectNextStageID,
+    OtherStages = p_OtherStages, SendExpiryWarnings = coalesce(p_SendExpiryWarnings, false), Warning1 = coalesce(p_Warning1, false),
+    Warning1Days = p_Warning1Days, Warning2 = coalesce(p_Warning2, false), Warning2Days = p_Warning2Days, Warning3 = coalesce(p_Warning3, false),
+    Warning3Days = p_Warning3Days, AllowHold = coalesce(p_AllowHold, false), DefaultStatusID = p_DefaultStatusID
+  WHERE StageID = NewID;
+END $$;
+
+-- Stage.LoadFees: "EXEC ARC_LoadFees <StageID>" -> the stage's fees with their kind's name (FeeTypeString).
+CREATE OR REPLACE FUNCTION ARC_LoadFees(p_StageID integer)
+RETURNS TABLE (FeeID integer, StageID integer, ProcessID integer, ClientID integer, FeeType integer, FeeTypeString varchar, Description text,
+  Amount numeric(19,4), RefundableDeposit boolean, PostingCodeID integer, TAcctID integer, SubmissionTypes text)
+LANGUAGE sql STABLE AS $$
+  SELECT f.FeeID, f.StageID, f.ProcessID, f.ClientID, f.FeeType, t.FeeType, f.Description, f.Amount, f.RefundableDeposit, f.PostingCodeID,
+         f.TAcctID, f.SubmissionTypes
+  FROM ARC_Fees f LEFT JOIN ARC_FeeTypes t ON t.FeeTypeID = f.FeeType
+  WHERE f.StageID = $1 AND NOT f.IsDeleted ORDER BY f.FeeID
+$$;
+
+-- Fee.Save: "ARC_SaveFee" (@NewID out) adds or changes a stage fee.
+CREATE OR REPLACE FUNCTION ARC_SaveFee(p_FeeID integer, p_StageID integer, p_ProcessID integer, p_ClientID integer, p_FeeType integer,
+  p_Description text, p_Amount numeric, p_RefundableDeposit boolean, p_PostingCodeID integer, p_TAcctID integer, p_SubmissionTypes text,
+  p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_FeeID, 0) > 0 THEN
+    UPDATE ARC_Fees SET StageID = p_StageID, ProcessID = p_ProcessID, ClientID = coalesce(p_ClientID, 0), FeeType = p_FeeType,
+      Description = p_Description, Amount = p_Amount, RefundableDeposit = coalesce(p_RefundableDeposit, false), PostingCodeID = p_PostingCodeID,
+      TAcctID = p_TAcctID, SubmissionTypes = p_SubmissionTypes, LastModified = now()::timestamp, ModifiedBy = p_UserID
+    WHERE FeeID = p_FeeID;
+    NewID := p_FeeID;
+  ELSE
+    INSERT INTO ARC_Fees (StageID, ProcessID, ClientID, FeeType, Description, Amount, RefundableDeposit, PostingCodeID, TAcctID, SubmissionTypes, CreatedBy)
+    VALUES (p_StageID, p_ProcessID, coalesce(p_ClientID, 0), p_FeeType, p_Description, p_Amount, coalesce(p_RefundableDeposit, false),
+      p_PostingCodeID, p_TAcctID, p_SubmissionTypes, p_UserID)
+    RETURNING FeeID INTO NewID;
+  END IF;
+END $$;
+
+-- Stage.LoadDocuments: "EXEC ARC_LoadStageDocuments <StageID>, <ClientID>" -> the stage's documents for every
+-- association and for this one.
+CREATE OR REPLACE FUNCTION ARC_LoadStageDocuments(p_StageID integer, p_ClientID integer) RETURNS SETOF ARC_StageDocuments
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ARC_StageDocuments d WHERE d.StageID = $1 AND d.ClientID IN (0, coalesce($2, 0)) AND NOT d.IsDeleted ORDER BY d.ClientID, d.StageDocumentID
+$$;
+
+-- ARC_StageDocument.Save: "ARC_SaveStageDocument" (@NewID out) adds or changes a stage document.
+CREATE OR REPLACE FUNCTION ARC_SaveStageDocument(p_StageDocumentID integer, p_StageID integer, p_ProcessID integer, p_ClientID integer,
+  p_SubmissionTypeID integer, p_DocumentID integer, p_Name varchar, p_Type integer, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_StageDocumentID, 0) > 0 THEN
+    UPDATE ARC_StageDocuments SET StageID = p_StageID, ProcessID = p_ProcessID, ClientID = coalesce(p_ClientID, 0), SubmissionTypeID = p_SubmissionTypeID,
+      DocumentID = p_DocumentID, Name = p_Name, Type = p_Type, LastModified = now()::timestamp, ModifiedBy = p_UserID
+    WHERE StageDocumentID = p_StageDocumentID;
+    NewID := p_StageDocumentID;
+  ELSE
+    INSERT INTO ARC_StageDocuments (StageID, ProcessID, ClientID, SubmissionTypeID, DocumentID, Name, Type, CreatedBy)
+    VALUES (p_StageID, p_ProcessID, coalesce(p_ClientID, 0), p_SubmissionTypeID, p_DocumentID, p_Name, p_Type, p_UserID)
+    RETURNING StageDocumentID INTO NewID;
+  END IF;
+END $$;
+
+-- Stage.LoadTemplates: "EXEC ARC_LoadStageTemplates <StageID>, <ClientID>" -> the stage's letter templates for every
+-- association and for this one.
+CREATE OR REPLACE FUNCTION ARC_LoadStageTemplates(p_StageID integer, p_ClientID integer) RETURNS SETOF ARC_StageTemplates
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ARC_StageTemplates t WHERE t.StageID = $1 AND t.ClientID IN (0, coalesce($2, 0)) AND NOT t.IsDeleted ORDER BY t.ClientID, t.StageTemplateID
+$$;
+
+-- ARC_StageTemplate.Save: "ARC_SaveStageTemplate" (@NewID out) adds or changes a stage letter template.
+CREATE OR REPLACE FUNCTION ARC_SaveStageTemplate(p_StageTemplateID integer, p_StageID integer, p_ProcessID integer, p_ClientID integer,
+  p_SubmissionTypeID integer, p_TemplateID integer, p_Name varchar, p_Type integer, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_StageTemplateID, 0) > 0 THEN
+    UPDATE ARC_StageTemplates SET StageID = p_StageID, ProcessID = p_ProcessID, ClientID = coalesce(p_ClientID, 0), SubmissionTypeID = p_SubmissionTypeID,
+      TemplateID = p_TemplateID, Name = p_Name, Type = p_Type, LastModified = now()::timestamp, ModifiedBy = p_UserID
+    WHERE StageTemplateID = p_StageTemplateID;
+    NewID := p_StageTemplateID;
+  ELSE
+    INSERT INTO ARC_StageTemplates (StageID, ProcessID, ClientID, SubmissionTypeID, TemplateID, Name, Type, CreatedBy)
+    VALUES (p_StageID, p_ProcessID, coalesce(p_ClientID, 0), p_SubmissionTypeID, p_TemplateID, p_Name, p_Type, p_UserID)
+    RETURNING StageTemplateID INTO NewID;
+  END IF;
+END $$;
+
+-- Stage.LoadChecklistItems: "EXEC ARC_LoadChecklistItems <StageID>, <ClientID>" -> the stage's checklist for every
+-- association and for this one.
+CREATE OR REPLACE FUNCTION ARC_LoadChecklistItems(p_StageID integer, p_ClientID integer) RETURNS SETOF ARC_ChecklistItems
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ARC_ChecklistItems c WHERE c.StageID = $1 AND c.ClientID IN (0, coalesce($2, 0)) AND NOT c.IsDeleted ORDER BY c.ClientID, c.ChecklistItemID
+$$;
+
+-- ARC_ChecklistItem.Save: "ARC_SaveStageChecklistItem" (@NewID out) adds or changes a checklist item.
+CREATE OR REPLACE FUNCTION ARC_SaveStageChecklistItem(p_ChecklistItemID integer, p_StageID integer, p_ProcessID integer, p_ClientID integer,
+  p_SubmissionTypeID integer, p_Name varchar, p_Description text, p_ResponsibleParty integer, p_RequirementType integer, p_UserID integer,
+  OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_ChecklistItemID, 0) > 0 THEN
+    UPDATE ARC_ChecklistItems SET StageID = p_StageID, ProcessID = p_ProcessID, ClientID = coalesce(p_ClientID, 0), SubmissionTypeID = p_SubmissionTypeID,
+      Name = p_Name, Description = p_Description, ResponsibleParty = p_ResponsibleParty, RequirementType = p_RequirementType,
+      LastModified = now()::timestamp, ModifiedBy = p_UserID
+    WHERE ChecklistItemID = p_ChecklistItemID;
+    NewID := p_ChecklistItemID;
+  ELSE
+    INSERT INTO ARC_ChecklistItems (StageID, ProcessID, ClientID, SubmissionTypeID, Name, Description, ResponsibleParty, RequirementType, CreatedBy)
+    VALUES (p_StageID, p_ProcessID, coalesce(p_ClientID, 0), p_SubmissionTypeID, p_Name, p_Description, p_ResponsibleParty, p_RequirementType, p_UserID)
+    RETURNING ChecklistItemID INTO NewID;
+  END IF;
+END $$;
+
+-- frmViolation: "EXEC [GetNextViolationNumber] '<client code>', '<group code>', <ClientID>, <year>" -> the next violation
+-- number of the association and year: client code, group code, year and a running number (scalar).
+CREATE OR REPLACE FUNCTION GetNextViolationNumber(p_ClientCode varchar, p_GroupCode varchar, p_ClientID integer, p_Year integer)
+RETURNS TABLE (ViolationNumber varchar)
+LANGUAGE sql STABLE AS $$
+  WITH pre AS (SELECT concat_ws('-', nullif(trim($1), ''), nullif(trim($2), ''), $4::text) || '-' AS p)
+  SELECT (pre.p || lpad((coalesce(max(substr(v.ViolationNumber, length(pre.p) + 1)::integer), 0) + 1)::text, 4, '0'))::varchar
+  FROM pre LEFT JOIN Violations v ON v.ClientID = $3 AND left(v.ViolationNumber, length(pre.p)) = pre.p
+       AND substr(v.ViolationNumber, length(pre.p) + 1) ~ '^[0-9]+$'
+  GROUP BY pre.p
+$$;
+
+-- frmProblem: "EXEC GetNextWorkOrderNumber '<client code>', '<group code>', <ClientID>, <year>" -> the next work order
+-- number of the association and year, made as the violation numbers are (scalar).
+CREATE OR REPLACE FUNCTION GetNextWorkOrderNumber(p_ClientCode varchar, p_GroupCode varchar, p_ClientID integer, p_Year integer)
+RETURNS TABLE (WorkOrderNumber varchar)
+LANGUAGE sql STABLE AS $$
+  WITH pre AS (SELECT concat_ws('-', nullif(trim($1), ''), nullif(trim($2), ''), $4::text) || '-' AS p)
+  SELECT (pre.p || lpad((coalesce(max(substr(m.WorkOrderNumber, length(pre.p) + 1)::integer), 0) + 1)::text, 4, '0'))::varchar
+  FROM pre LEFT JOIN MaintenanceProblems m ON m.ClientID = $3 AND left(m.WorkOrderNumber, length(pre.p)) = pre.p
+       AND substr(m.WorkOrderNumber, length(pre.p) + 1) ~ '^[0-9]+$'
+  GROUP BY pre.p
+$$;
+
+-- frmDXViolationViewer.UpdateViolation: "[CheckUpdateViolationRows]" -> the server setting (SettingValue, 1 = on) that lets
+-- the viewer refresh edited violations' rows in place; kept in Settings under the procedure's name.
+CREATE OR REPLACE FUNCTION CheckUpdateViolationRows() RETURNS TABLE (SettingValue text)
+LANGUAGE sql STABLE AS $$
+  SELECT s.SettingValue FROM Settings s WHERE s.SettingName = 'CheckUpdateViolationRows' ORDER BY s.SettingID LIMIT 1
+$$;
+
+-- frmDXMaintenanceViewer.UpdateMaintenanceProblem: "[CheckUpdateProblemRows]" -> the same for work orders.
+CREATE OR REPLACE FUNCTION CheckUpdateProblemRows() RETURNS TABLE (SettingValue text)
+LANGUAGE sql STABLE AS $$
+  SELECT s.SettingValue FROM Settings s WHERE s.SettingName = 'CheckUpdateProblemRows' ORDER BY s.SettingID LIMIT 1
+$$;
+
+-- frmDXViolationViewer: "EXEC [GetLastViolationTemplateName] <ViolationID>" -> the template name of the violation's last
+-- printed letter (scalar).
+CREATE OR REPLACE FUNCTION GetLastViolationTemplateName(p_ViolationID integer) RETURNS TABLE (Name varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT t.Name::varchar FROM PrintedDocuments d JOIN Templates t ON t.TemplateID = d.TemplateID
+  WHERE d.RefType = 5 AND d.RefID = $1 AND NOT d.IsDeleted ORDER BY d.PDocID DESC LIMIT 1
+$$;
+
+-- frmDXMaintenanceViewer: "EXEC [GetLastProblemTemplateName] <ProblemID>" -> the template name of the work order's last
+-- printed document (scalar).
+CREATE OR REPLACE FUNCTION GetLastProblemTemplateName(p_ProblemID integer) RETURNS TABLE (Name varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT t.Name::varchar FROM PrintedDocuments d JOIN Templates t ON t.TemplateID = d.TemplateID
+  WHERE d.RefType = 6 AND d.RefID = $1 AND NOT d.IsDeleted ORDER BY d.PDocID DESC LIMIT 1
+$$;
+
+-- The reprint of a work order's or request's letters: the documents printed for a reference (RefType, RefID)
+-- from a template, newest first, with the printing date and the template's name (DisplayName).
+DROP TYPE IF EXISTS PrintedDocRow CASCADE;
+CREATE TYPE PrintedDocRow AS (PDocID integer, RefType integer, RefID integer, TemplateID integer, RecipientType integer,
+  RecipientID integer, DateCreated timestamp, DisplayName varchar);
+
+CREATE OR REPLACE FUNCTION PrintedDocRows(p_RefType integer, p_RefID integer, p_TemplateID integer) RETURNS SETOF PrintedDocRow
+LANGUAGE sql STABLE AS $$
+  SELECT d.PDocID, d.RefType, d.RefID, d.TemplateID, d.RecipientType, d.RecipientID, d.DateCreated, t.Name::varchar
+  FROM PrintedDocuments d LEFT JOIN Templates t ON t.TemplateID = d.TemplateID
+  WHERE d.RefType = $1 AND d.RefID = $2 AND d.TemplateID = $3 AND NOT d.IsDeleted
+  ORDER BY d.DateCreated DESC, d.PDocID DESC
+$$;
+
+-- frmProblem / frmArchitectural: "EXEC [GetPreviouslyPrintedDocIDs] <RefType>, <RefID>, <TemplateID>".
+CREATE OR REPLACE FUNCTION GetPreviouslyPrintedDocIDs(p_RefType integer, p_RefID integer, p_TemplateID integer) RETURNS SETOF PrintedDocRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM PrintedDocRows($1, $2, $3) $$;
+
+-- frmProblem: "EXEC GetPreviouslyPrintedDocID <RefType>, <RefID>, <TemplateID>" (the same list).
+CREATE OR REPLACE FUNCTION GetPreviouslyPrintedDocID(p_RefType integer, p_RefID integer, p_TemplateID integer) RETURNS SETOF PrintedDocRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM PrintedDocRows($1, $2, $3) $$;
+
+-- frmProblem: "EXEC [GetPreviouslyPrintedDocFromID] <RefType>, <RefID>, <TemplateID>, <PDocID>" -> that printed document
+-- when it belongs to the reference and template.
+CREATE OR REPLACE FUNCTION GetPreviouslyPrintedDocFromID(p_RefType integer, p_RefID integer, p_TemplateID integer, p_PDocID integer) RETURNS SETOF PrintedDocRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM PrintedDocRows($1, $2, $3) r WHERE r.PDocID = $4 $$;
+
+-- frmEmailAlert / Email: "EXEC GetEmailAlertCategoryID <recipient's object type>, <RefID>" -> the "Email Alert" note
+-- category of the note type the recipient's notes take (contact 24: primary contact 33; vendor 14: vendor primary 34;
+-- association contact 25: client 2), added when the type has none (scalar).
+CREATE OR REPLACE FUNCTION GetEmailAlertCategoryID(p_Type integer, p_RefID integer) RETURNS TABLE (CategoryID integer)
+LANGUAGE plpgsql AS $$
+DECLARE v_nt integer := CASE p_Type WHEN 24 THEN 33 WHEN 14 THEN 34 WHEN 25 THEN 2 END;
+        v_id integer;
+BEGIN
+  IF v_nt IS NULL THEN CategoryID := 0; RETURN NEXT; RETURN; END IF;
+  SELECT c.CategoryID INTO v_id FROM NoteCategories c WHERE c.NoteType = v_nt AND c.CategoryName = 'Email Alert' AND NOT c.IsDeleted
+  ORDER BY c.CategoryID LIMIT 1;
+  IF v_id IS NULL THEN
+    INSERT INTO NoteCategories (NoteType, CategoryName) VALUES (v_nt, 'Email Alert') RETURNING NoteCategories.CategoryID INTO v_id;
+  END IF;
+  CategoryID := v_id;
+  RETURN NEXT;
+END $$;
+
+-- frmEmailAlert / Email: "GetUnitAccountIDFromContactID @ContactID" -> the contact's (first) owner account (scalar).
+CREATE OR REPLACE FUNCTION GetUnitAccountIDFromContactID(p_ContactID integer) RETURNS TABLE (UnitAccountID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT l.UnitAccountID FROM LinkContactToUnitAccount l WHERE l.ContactID = $1 ORDER BY l.UnitAccountID LIMIT 1
+$$;
+
+-- Mailing labels (frmArchitectural, frmDXArchitecturalViewer, frmDXViolationViewer): "GetAddressLabelInfoForContactID
+-- @ContactID, @Option" -> the contact's name and mailing address, with the address of the contact's home beside it
+-- (Unit... columns) for labels that go to the home.
+CREATE OR REPLACE FUNCTION GetAddressLabelInfoForContactID(p_ContactID integer, p_Option integer)
+RETURNS TABLE (ContactID integer, DisplayName varchar, FirstName1 varchar, LastName1 varchar, Entity varchar, InCareOf varchar,
+  Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar, UnitNumber varchar, Country varchar,
+  UnitAddress1 varchar, UnitAddress2 varchar, UnitCity varchar, UnitState varchar, UnitZipCode varchar, UnitUnitNumber varchar,
+  UnitCountry varchar, AccountNumber varchar, LotNumber varchar, ClientCode varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ContactID, c.DisplayName::varchar, c.FirstName1::varchar, c.LastName1::varchar, c.Entity::varchar, c.InCareOf::varchar,
+         c.Address1::varchar, c.Address2::varchar, c.City::varchar, c.State::varchar, c.ZipCode::varchar, c.UnitNumber::varchar, c.Country::varchar,
+         u.Address1::varchar, u.Address2::varchar, u.City::varchar, u.State::varchar, u.ZipCode::varchar, u.UnitNumber::varchar, u.Country::varchar,
+         ua.AccountNumber::varchar, u.LotNumber::varchar, cl.ClientCode::varchar
+  FROM Contacts c
+  LEFT JOIN LATERAL (SELECT l.UnitAccountID FROM LinkContactToUnitAccount l WHERE l.ContactID = c.ContactID ORDER BY l.UnitAccountID LIMIT 1) l ON true
+  LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = coalesce(l.UnitAccountID, c.UnitAccountID)
+  LEFT JOIN Units u ON u.UnitID = coalesce(ua.UnitID, c.UnitID)
+  LEFT JOIN Clients cl ON cl.ClientID = u.ClientID
+  WHERE c.ContactID = $1
+$$;
+
+-- frmDXMaintenanceViewer: "EXEC GetAddressLabelInfoForVendorID <VendorID>, 0" -> the vendor's name and address for a label.
+CREATE OR REPLACE FUNCTION GetAddressLabelInfoForVendorID(p_VendorID integer, p_Option integer)
+RETURNS TABLE (VendorID integer, DisplayName varchar, Name varchar, Address1 varchar, Address2 varchar, City varchar, State varchar,
+  ZipCode varchar, Country varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT v.VendorID, coalesce(v.CompanyName, v.VendorName)::varchar, v.VendorName::varchar, v.Address1::varchar, v.Address2::varchar,
+         v.City::varchar, v.State::varchar, v.Zip::varchar, v.Country::varchar
+  FROM Vendors v WHERE v.VendorID = $1
+$$;

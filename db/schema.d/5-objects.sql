@@ -897,3 +897,269 @@ ALTER TABLE ErrorLog ADD COLUMN IF NOT EXISTS RefType integer;
 ALTER TABLE ErrorLog ADD COLUMN IF NOT EXISTS RefID integer;
 ALTER TABLE ErrorLog ADD COLUMN IF NOT EXISTS Text text;
 ALTER TABLE ErrorLog ADD COLUMN IF NOT EXISTS LogDate timestamp NOT NULL DEFAULT LOCALTIMESTAMP;
+
+-- Requests for a bank account's number (SaveBankAccountRequest2, GetBankAccountRequest).
+CREATE TABLE IF NOT EXISTS BankAccountRequests (RequestID serial PRIMARY KEY);
+ALTER TABLE BankAccountRequests ADD COLUMN IF NOT EXISTS AccountID integer;
+ALTER TABLE BankAccountRequests ADD COLUMN IF NOT EXISTS SubmittedDate timestamp;
+ALTER TABLE BankAccountRequests ADD COLUMN IF NOT EXISTS AccountNumber varchar(50);
+ALTER TABLE BankAccountRequests ADD COLUMN IF NOT EXISTS Status integer NOT NULL DEFAULT 0;
+ALTER TABLE BankAccountRequests ADD COLUMN IF NOT EXISTS UserID integer;
+
+-- Tokens that confirm a transaction was written whole (GetTransactionConfirmationToken, FinalizeTransactionConfirmation).
+CREATE TABLE IF NOT EXISTS GLTransactionConfirmations (TCID serial PRIMARY KEY);
+ALTER TABLE GLTransactionConfirmations ADD COLUMN IF NOT EXISTS Success boolean NOT NULL DEFAULT false;
+ALTER TABLE GLTransactionConfirmations ADD COLUMN IF NOT EXISTS ConfirmedDate timestamp;
+
+-- Printed letters tied to violation and problem actions (SaveActionPDocLink).
+CREATE TABLE IF NOT EXISTS ActionPDocLinks (RefType integer NOT NULL, RefID integer NOT NULL, ActionDate timestamp, PDocID integer NOT NULL);
+
+-- The AP partners' tokens (SaveApPartnerProviderToken, GetApPartnerProviderToken).
+CREATE TABLE IF NOT EXISTS ApPartnerProviderTokens (PartnerProvider varchar(50) NOT NULL, Token text, ExpirationDate timestamp);
+
+-- The kinds of pass, badge and key (SavePassBadgeKeyType).
+CREATE TABLE IF NOT EXISTS PassBadgeKeyTypes (TypeID serial PRIMARY KEY, TypeName varchar(100));
+
+-- The program's versions (SaveVersion).
+CREATE TABLE IF NOT EXISTS Versions (VersionID serial PRIMARY KEY, VersionNumber varchar(20), VersionDate timestamp, URL varchar(255));
+
+-- The legal firm's matter types and the clients' stage settings (SaveiColligoMatterType, SaveiColligoFirmStageSetting).
+CREATE TABLE IF NOT EXISTS iColligoMatterTypes (MatterTypeID serial PRIMARY KEY, iColligoMatterID integer, MatterType varchar(255), FirmID integer);
+CREATE TABLE IF NOT EXISTS iColligoFirmStageSettings (ClientID integer, FirmID integer, StageID integer, MatterTypeID integer, Title text, LongDescription text);
+
+-- The rows of the other objects saved above (lockbox records, e-mail alerts, check settings, custom fields, web links...).
+CREATE TABLE IF NOT EXISTS EmailAlerts (AlertID serial PRIMARY KEY);
+ALTER TABLE EmailAlerts ADD COLUMN IF NOT EXISTS Sender varchar;
+ALTER TABLE EmailAlerts ADD COLUMN IF NOT EXISTS DisplayName varchar;
+ALTER TABLE EmailAlerts ADD COLUMN IF NOT EXISTS ReplyTo varchar;
+ALTER TABLE EmailAlerts ADD COLUMN IF NOT EXISTS Priority integer;
+ALTER TABLE EmailAlerts ADD COLUMN IF NOT EXISTS ReturnReceipt boolean;
+ALTER TABLE EmailAlerts ADD COLUMN IF NOT EXISTS Subject varchar;
+ALTER TABLE EmailAlerts ADD COLUMN IF NOT EXISTS Body text;
+ALTER TABLE EmailAlerts ADD COLUMN IF NOT EXISTS ToSuccess text;
+ALTER TABLE EmailAlerts ADD COLUMN IF NOT EXISTS ToFailed text;
+ALTER TABLE EmailAlerts ADD COLUMN IF NOT EXISTS SMTPServer varchar;
+ALTER TABLE EmailAlerts ADD COLUMN IF NOT EXISTS AuthorName varchar;
+ALTER TABLE EmailAlerts ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+CREATE TABLE IF NOT EXISTS CheckSettings (CheckSettingID serial PRIMARY KEY);
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS Name varchar;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS IsDefault boolean;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS Position integer;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS Dimensions integer;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS Logo boolean;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS ClientName boolean;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS Phone boolean;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS UpperSigLine boolean;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS LowerSigLine boolean;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS UpperSig boolean;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS LowerSig boolean;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS Center boolean;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS MICRAmount boolean;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS Memo boolean;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS Address boolean;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS ClientNameFontName varchar;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS ClientNameFontStyle integer;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS ClientPhoneFontName varchar;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS ClientPhoneFontStyle integer;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS ClientAddressFontName varchar;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS ClientAddressFontStyle integer;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS CheckNumberFontName varchar;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS CheckNumberFontStyle integer;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS DateFontName varchar;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS DateFontStyle integer;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS AddresseeFontName varchar;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS AddresseeFontStyle integer;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS AmountFontName varchar;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS AmountFontStyle integer;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS AmountTextFontName varchar;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS AmountTextFontStyle integer;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS MailingAddressFontName varchar;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS MailingAddressFontStyle integer;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS MemoFontName varchar;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS MemoFontStyle integer;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS PayeeUpperCase boolean;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS HeaderFontName varchar;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS HeaderFontStyle integer;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS RowsFontName varchar;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS RowsFontStyle integer;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS Headers text;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS Rows text;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS dy integer;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS UsePrePrintedCheckStock boolean;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS ReturnAddressLeft integer;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS ReturnAddressTop integer;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS AddresseeUpDown integer;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS AddresseeLeftRight integer;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS WrittenAmountUpDown integer;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS WrittenAmountLeftRight integer;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS VoidCheckAFter boolean;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS VoidCheckAfterText varchar;
+ALTER TABLE CheckSettings ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+CREATE TABLE IF NOT EXISTS CFTypes (ID serial PRIMARY KEY);
+ALTER TABLE CFTypes ADD COLUMN IF NOT EXISTS CFDisplayName text;
+ALTER TABLE CFTypes ADD COLUMN IF NOT EXISTS CFTemplateCode varchar;
+ALTER TABLE CFTypes ADD COLUMN IF NOT EXISTS CFDataType integer;
+ALTER TABLE CFTypes ADD COLUMN IF NOT EXISTS CFSearchCategoryID integer;
+ALTER TABLE CFTypes ADD COLUMN IF NOT EXISTS CFLinkID integer;
+ALTER TABLE CFTypes ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE CFTypes ADD COLUMN IF NOT EXISTS CFTargetRefTypeID integer;
+ALTER TABLE CFTypes ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+ALTER TABLE CFTypes ADD COLUMN IF NOT EXISTS FSI boolean;
+ALTER TABLE CFTypes ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+CREATE TABLE IF NOT EXISTS MaintenanceCompanyInvoiceLineItems (MCLineItemID serial PRIMARY KEY);
+ALTER TABLE MaintenanceCompanyInvoiceLineItems ADD COLUMN IF NOT EXISTS MCInvoiceID integer;
+ALTER TABLE MaintenanceCompanyInvoiceLineItems ADD COLUMN IF NOT EXISTS CaliberLineItemID integer;
+ALTER TABLE MaintenanceCompanyInvoiceLineItems ADD COLUMN IF NOT EXISTS CategoryID integer;
+ALTER TABLE MaintenanceCompanyInvoiceLineItems ADD COLUMN IF NOT EXISTS Code varchar;
+ALTER TABLE MaintenanceCompanyInvoiceLineItems ADD COLUMN IF NOT EXISTS Amount numeric(19,4);
+ALTER TABLE MaintenanceCompanyInvoiceLineItems ADD COLUMN IF NOT EXISTS AmountPer numeric(19,4);
+ALTER TABLE MaintenanceCompanyInvoiceLineItems ADD COLUMN IF NOT EXISTS Quanity numeric(19,4);
+ALTER TABLE MaintenanceCompanyInvoiceLineItems ADD COLUMN IF NOT EXISTS Description text;
+ALTER TABLE MaintenanceCompanyInvoiceLineItems ADD COLUMN IF NOT EXISTS TaxAmount numeric(19,4);
+ALTER TABLE MaintenanceCompanyInvoiceLineItems ADD COLUMN IF NOT EXISTS Type integer;
+ALTER TABLE MaintenanceCompanyInvoiceLineItems ADD COLUMN IF NOT EXISTS EmployeeID integer;
+ALTER TABLE MaintenanceCompanyInvoiceLineItems ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+CREATE TABLE IF NOT EXISTS MaintenanceLocations (MLocID serial PRIMARY KEY);
+ALTER TABLE MaintenanceLocations ADD COLUMN IF NOT EXISTS Location varchar;
+ALTER TABLE MaintenanceLocations ADD COLUMN IF NOT EXISTS SalesTax numeric(19,4);
+ALTER TABLE MaintenanceLocations ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+CREATE TABLE IF NOT EXISTS WebComms (WebCommID serial PRIMARY KEY);
+ALTER TABLE WebComms ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE WebComms ADD COLUMN IF NOT EXISTS ItemType integer;
+ALTER TABLE WebComms ADD COLUMN IF NOT EXISTS LinkText text;
+ALTER TABLE WebComms ADD COLUMN IF NOT EXISTS SubjectLine text;
+ALTER TABLE WebComms ADD COLUMN IF NOT EXISTS Emails text;
+ALTER TABLE WebComms ADD COLUMN IF NOT EXISTS DisplayOrder integer;
+ALTER TABLE WebComms ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+-- The employees who made up a deposit (DepositContributor).
+CREATE TABLE IF NOT EXISTS DepositContributors (DCID serial PRIMARY KEY, DepositID integer NOT NULL, EmployeeID integer NOT NULL);
+
+-- Integration partners (SaveIntegrationPartner, LoadIntegrationPartner) and the banks' partner settings.
+CREATE TABLE IF NOT EXISTS IntegrationPartners (IntegrationPartnerID serial PRIMARY KEY, CompanyName varchar(50), BaseUrl varchar(255), ClientID varchar(100),
+  ClientSecret varchar(100), Token varchar(100), Visibility varchar(50), AllowEditCredentials boolean NOT NULL DEFAULT false);
+CREATE TABLE IF NOT EXISTS IntegrationPartnerSettings (IntegrationPartnerID integer NOT NULL, ProviderID integer, BankName varchar(100));
+
+-- ===== Tables the objects' own SQL names =====
+
+-- A client's own order and showing of the web document folders (frmSelectClientWebDocumentFolder).
+CREATE TABLE IF NOT EXISTS CaliberWebHierarchy_ClientExceptions (
+  ID serial PRIMARY KEY,
+  CategoryID integer NOT NULL,
+  ClientID integer NOT NULL,
+  DisplayOrder integer NOT NULL DEFAULT 0,
+  Show boolean NOT NULL DEFAULT true,
+  AuthType integer NOT NULL DEFAULT 0
+);
+
+-- The web payment providers and their fields (CaliberWebPaymentProvider, CaliberWebProviderFields).
+CREATE TABLE IF NOT EXISTS CaliberWebPaymentProviders (
+  ProviderID serial PRIMARY KEY,
+  ProviderName varchar(100),
+  QueryStringFormat text,
+  URL varchar(255),
+  TenDigitAccountNumbers boolean NOT NULL DEFAULT false,
+  OptionLabel varchar(100),
+  IsDefault boolean NOT NULL DEFAULT false
+);
+CREATE TABLE IF NOT EXISTS CaliberWebProviderFields (
+  FieldID serial PRIMARY KEY,
+  ProviderID integer NOT NULL,
+  Label varchar(100),
+  Value text,
+  IsPassword boolean NOT NULL DEFAULT false
+);
+
+-- A client's logo (Client.ClientLogo reads ClientDetails.ClientLogo through DownloadObject).
+CREATE TABLE IF NOT EXISTS ClientDetails (
+  ClientID integer PRIMARY KEY,
+  ClientLogo bytea
+);
+
+-- The company's e-mail settings, stored whole (GlobalEmailSettings: ID, SettingBlob).
+CREATE TABLE IF NOT EXISTS GlobalEmailSettings (
+  ID serial PRIMARY KEY,
+  SettingBlob bytea
+);
+
+-- Import definitions and the banks they are linked to (the import and lockbox setups).
+CREATE TABLE IF NOT EXISTS ImportDefinitions (
+  ImportDefinitionID serial PRIMARY KEY,
+  DefinitionName varchar(100),
+  DefinitionBlob bytea,
+  ImportTypeEnum integer NOT NULL DEFAULT 0,
+  LockboxTAccountID integer NOT NULL DEFAULT 0,
+  LockboxPostingCodeID integer NOT NULL DEFAULT 0,
+  IsDeleted boolean NOT NULL DEFAULT false,
+  CreatedBy integer, LastModified timestamp, ModifiedBy integer
+);
+CREATE TABLE IF NOT EXISTS ImportLinkToBank (
+  LinkID serial PRIMARY KEY,
+  ImportDefID integer NOT NULL,
+  BankID integer NOT NULL,
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP,
+  TaskAgentFileTemplateId integer
+);
+
+-- The templates a custom field code is used in (CustomFieldCode).
+CREATE TABLE IF NOT EXISTS LinkCustomFieldCodeToTemplate (
+  CFCID integer NOT NULL,
+  TemplateID integer NOT NULL
+);
+
+-- The time and material entries a maintenance company's invoice line covers.
+CREATE TABLE IF NOT EXISTS MaintenanceCompanyLineItemDetails (
+  MCLineItemID integer NOT NULL,
+  TMID integer NOT NULL
+);
+
+-- Third-party contacts of an object (ThirdPartyContact).
+CREATE TABLE IF NOT EXISTS ThirdPartyContacts (
+  ThirdPartyContactID serial PRIMARY KEY,
+  RefType integer NOT NULL, RefID integer NOT NULL,
+  Show boolean NOT NULL DEFAULT true,
+  Name varchar(200), NameOption integer NOT NULL DEFAULT 0, Position varchar(100), Company varchar(200),
+  Phone varchar(50), Email varchar(255),
+  Address1 varchar(200), Address2 varchar(200), City varchar(100), State varchar(50), ZipCode varchar(20), Country varchar(100),
+  AllowAccess boolean NOT NULL DEFAULT false, UserID varchar(100), Password varchar(100), SendLetters boolean NOT NULL DEFAULT false,
+  CreatedBy integer, LastModified timestamp, ModifiedBy integer,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+-- The links and e-mail forms a client's web site shows (WebLink).
+CREATE TABLE IF NOT EXISTS WebLinks (
+  WebLinkID serial PRIMARY KEY,
+  ClientID integer NOT NULL,
+  CategoryID integer NOT NULL DEFAULT 0,
+  LinkType integer NOT NULL DEFAULT 0,
+  LinkText text, SubjectLine text, Emails text, URL text,
+  DisplayOrder integer NOT NULL DEFAULT 0,
+  AuthType integer NOT NULL DEFAULT 0,
+  ParentWebLinkID integer NOT NULL DEFAULT 0,
+  CreatedBy integer, LastModified timestamp, ModifiedBy integer,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+-- The mailing matrix: each kind of correspondence with its default and enabled ways, and the defaults by kind of contact.
+CREATE TABLE IF NOT EXISTS MailingMatrixDefaults (MailingMatrixID serial PRIMARY KEY);
+ALTER TABLE MailingMatrixDefaults ADD COLUMN IF NOT EXISTS Correspondence varchar(400);
+ALTER TABLE MailingMatrixDefaults ADD COLUMN IF NOT EXISTS DefaultBitMask integer NOT NULL DEFAULT 0;
+ALTER TABLE MailingMatrixDefaults ADD COLUMN IF NOT EXISTS EnabledBitMask integer NOT NULL DEFAULT 0;
+ALTER TABLE MailingMatrixDefaults ADD COLUMN IF NOT EXISTS MakeMailMandatory integer NOT NULL DEFAULT 0;
+ALTER TABLE MailingMatrixDefaults ADD COLUMN IF NOT EXISTS TemplateID integer;
+ALTER TABLE MailingMatrixDefaults ADD COLUMN IF NOT EXISTS UserType integer;
+CREATE TABLE IF NOT EXISTS ContactMailMatrixDefaults (ID serial PRIMARY KEY);
+ALTER TABLE ContactMailMatrixDefaults ADD COLUMN IF NOT EXISTS CorrespondenceTypeID integer;
+ALTER TABLE ContactMailMatrixDefaults ADD COLUMN IF NOT EXISTS ContactType integer;
+ALTER TABLE ContactMailMatrixDefaults ADD COLUMN IF NOT EXISTS DefaultBitMask integer NOT NULL DEFAULT 0;
+
+-- The web site's document folders (CaliberWeb_LoadDocNodes, GetWebDocFolderHierarchy).
+CREATE TABLE IF NOT EXISTS CaliberWebHierarchy (
+  CategoryID serial PRIMARY KEY,
+  ParentID integer NOT NULL DEFAULT 0,
+  CategoryName varchar(100),
+  CategoryType integer NOT NULL DEFAULT 0,
+  DisplayOrder integer NOT NULL DEFAULT 0,
+  Show boolean NOT NULL DEFAULT true,
+  AuthType integer NOT NULL DEFAULT 0
+);

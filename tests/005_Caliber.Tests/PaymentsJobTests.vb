@@ -104,7 +104,7 @@ Public Class PaymentsJobTests
     ' part, on what stays owed after the payment's date.
     <Fact>
     Public Sub InterestProcess_SavedAndLoaded_ChargesInterestOnTheOpenAssessments()
-        Exec("DELETE FROM AppliedPayments; DELETE FROM AppliedInterest; DELETE FROM InterestProcess_PostingCodes; DELETE FROM InterestProcesses; " &
+        Exec("DELETE FROM AppliedPayments; DELETE FROM AppliedInterest; DELETE FROM LateFeeExceptions; DELETE FROM InterestProcess_PostingCodes; DELETE FROM InterestProcesses; " &
              "INSERT INTO AppliedPayments (ARTransChargeID, ARTransPaymentID, Amount, PostingDate, ApplicationType) VALUES (2, 5, 100, '2026-01-15', 0)")
         Dim ip As New Delinquency.InterestProcess() With {.ClientID = 1, .Name = "Past-due interest", .Percentage = 18D, .Interval = AlmeVo.Enums.InterestIntervals.Annually,
                                                           .DaysLate = 30, .InterestPostingCodeID1 = 2, .AppliedPostingCodes = New ArrayList From {1}}
@@ -118,6 +118,87 @@ Public Class PaymentsJobTests
                                                                                                     True, False, Nothing, New List(Of Integer) From {1}, er), er)
         Assert.Equal({"WCH-0001|4.43|2", "WCH-0002|1.47|2", "WCH-0003|4.43|2"},
                      ds.Tables("Interest").Rows.Cast(Of DataRow).Select(Function(r) r("AccountNumber") & "|" & CDec(r("Amount")).ToString("0.00") & "|" & r("PostingCodeID")).OrderBy(Function(x) x).ToArray())
+    End Sub
+
+    ' Pending ACH (frmACHPendingBatches): a generated NACHA batch not yet posted is listed with its
+    ' bank, its total and count, and what of it is still unposted; a committed batch is not listed.
+    <Fact>
+    Public Sub PendingACH_ListsTheUncommittedBatchesWithTheirTotals()
+        Exec("DELETE FROM ACHBatchPayments; DELETE FROM ACHBatch; " &
+             "INSERT INTO ACHBatch (ACHBatchID, ACHBatchName, ACHBatchDate, ACHFileTime, BankID, CreatedBy) VALUES (1, 'ACH 2026-03-01', '2026-03-01', '0900', 1, 1), (2, 'ACH 2026-02-01', '2026-02-01', '0900', 1, 1); " &
+             "UPDATE ACHBatch SET Committed = true WHERE ACHBatchID = 2; " &
+             "INSERT INTO ACHBatchPayments (ACHBatchID, ClientID, UnitAccountID, TAcctID, PostingCodeID, PostingDate, ARTransactionID, Amount, Committed) VALUES " &
+             "(1, 1, 2, 1, 3, '2026-03-01', 2, 50, false), (1, 1, 3, 1, 3, '2026-03-01', 3, 150, true), (2, 1, 1, 1, 3, '2026-02-01', 1, 150, true)")
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmACHPendingBatches(SharedObjects.Globals.gUsr, False)
+                        Assert.True(CBool(GetType(Caliber.frmACHPendingBatches).GetMethod("LoadList", Any).Invoke(f, Nothing)))
+                        Dim grid = CType(GetType(Caliber.frmACHPendingBatches).GetField("_dgACHBatches", Any).GetValue(f), DataGridView)
+                        Dim row = Assert.Single(grid.Rows.Cast(Of DataGridViewRow))
+                        Assert.Equal(1, CInt(CType(row.Tag, DataRow)("ACHBatchID")))
+                        Assert.Equal("First Community Bank|$200.00|2|$50.00|1", String.Join("|", row.Cells(0).Value, row.Cells(4).Value, row.Cells(5).Value, row.Cells(6).Value, row.Cells(7).Value))
+                    End Using
+                End Sub)
+    End Sub
+
+    ' Application of payments, the clean-up after it (ARAutomation.RunApplicationCleanup): where more
+    ' was applied to a charge than it holds, the latest applications are cut back to the charge's
+    ' amount; the payment that was applied twice keeps only what its charge takes.
+    <Fact>
+    Public Sub ApplicationCleanup_CutsTheLatestApplicationsBackToTheCharge()
+        Exec("DELETE FROM AppliedPayments; " &
+             "INSERT INTO AppliedPayments (ARTransChargeID, ARTransPaymentID, Amount, PostingDate, ApplicationType) VALUES " &
+             "(1, 4, 120, '2026-01-10', 0), (1, 4, 80, '2026-01-12', 0), (2, 5, 100, '2026-01-15', 0)")
+        Dim er As String = ""
+        Dim ara As New BelteLin.ARAutomation(SharedObjects.Globals.gUsr)
+        ara.RunApplicationCleanup(1, mDB.Data, er)
+        Assert.Equal("", er)
+        Dim ds As New DataSet
+        Assert.True(mDB.Data.SelectFill("SELECT ARTransChargeID || '|' || ARTransPaymentID || '|' || to_char(Amount, 'FM990.00') AS R FROM AppliedPayments WHERE NOT IsDeleted ORDER BY ID", "A", ds, er), er)
+        Assert.Equal({"1|4|120.00", "1|4|30.00", "2|5|100.00"}, ds.Tables("A").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("R"))).ToArray())
+    End Sub
+
+    ' Interest skips an account while it has an interest exception that runs past the processing
+    ' date (ucLateFeeExceptions), and charges it again once the exception has ended.
+    <Fact>
+    Public Sub InterestProcess_SkipsAnAccountUnderAnInterestException()
+        Exec("DELETE FROM AppliedPayments; DELETE FROM LateFeeExceptions; DELETE FROM InterestProcess_PostingCodes; DELETE FROM InterestProcesses; " &
+             "INSERT INTO LateFeeExceptions (UnitAccountID, StartDate, EndDate, LateFee, Interest) VALUES (1, '2026-01-01', '2026-06-30', false, true)")
+        Dim ip As New Delinquency.InterestProcess() With {.ClientID = 1, .Name = "Past-due interest", .Percentage = 18D, .Interval = AlmeVo.Enums.InterestIntervals.Annually,
+                                                          .DaysLate = 30, .InterestPostingCodeID1 = 2, .AppliedPostingCodes = New ArrayList From {1}}
+        Dim er As String = ""
+        Assert.True(ip.Save(True, er), er)
+        Dim run = Function(onDate As Date) As String()
+                      Dim ds As New DataSet
+                      Assert.True(New Caliber.DelinquencyProcessing(SharedObjects.Globals.gUsr).RunInterestProcess(New ArrayList From {New Delinquency.InterestProcess(ip.InterestProcessID)}, ds, onDate, True,
+                                                                                                                  New Date(2000, 1, 1), True, False, Nothing, New List(Of Integer) From {1}, er), er)
+                      Return ds.Tables("Interest").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("AccountNumber"))).OrderBy(Function(x) x).ToArray()
+                  End Function
+        Assert.Equal({"WCH-0002", "WCH-0003"}, run(New Date(2026, 3, 2)))
+        Assert.Equal({"WCH-0001", "WCH-0002", "WCH-0003"}, run(New Date(2026, 7, 1)))
+    End Sub
+
+    ' Deposits: a closed register reopened from its items form (Reopen) is open again, without its
+    ' deposit date, and the deposits viewer's open-only list holds it.
+    <Fact>
+    Public Sub DepositRegister_ReopenedFromItsItems_IsListedOpenAgain()
+        Exec("DELETE FROM DepositItems; DELETE FROM Deposits; " &
+             "INSERT INTO Deposits (ClientID, BankAccountID, UserID, IsOpen, OpenDate, DepositDate) VALUES (1, 1, 1, false, '2026-01-20', '2026-02-01')")
+        Dim deposits = Function(filter As Integer) As DataRow()
+                           Dim ds As New DataSet, er As String = ""
+                           Assert.True(mDB.Data.SelectFill("EXEC LoadDeposits 0, 1, " & filter & ", 1", "D", ds, er), er)
+                           Return ds.Tables("D").Rows.Cast(Of DataRow).ToArray()
+                       End Function
+        Assert.Empty(deposits(0))
+        Dim closed As New Common_Objects.Deposit(Assert.Single(deposits(1)))
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmDepositItems(closed)
+                        GetType(Caliber.frmDepositItems).GetMethod("bbiReopen_ItemClick", Any).Invoke(f, {Nothing, Nothing})
+                    End Using
+                End Sub)
+        Dim reopened As New Common_Objects.Deposit(Assert.Single(deposits(0)))
+        Assert.Equal(closed.DepositID, reopened.DepositID)
+        Assert.True(reopened.IsOpen)
+        Assert.True(reopened.DepositDate < New Date(2000, 2, 2))
     End Sub
 
 End Class
