@@ -1039,3 +1039,23 @@ LANGUAGE sql STABLE AS $$
   WHERE NOT l.IsDeleted AND i.InvoiceDate >= date_trunc('day', $1) AND i.InvoiceDate < date_trunc('day', $2) + interval '1 day'
   GROUP BY c.ClientID, c.ClientName ORDER BY c.ClientName
 $$;
+
+-- frmViewMCBARTransactionRecord (a refund): the ledger lines of the refund invoice's GL transaction.
+CREATE OR REPLACE FUNCTION MCB_LoadGLEntriesByInvoice(InvoiceID integer)
+RETURNS TABLE (GLID integer, PostingDate timestamp, AccountID integer, AccountName varchar, CostCenterName varchar, Description varchar,
+  Debit boolean, Amount numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT e.* FROM Invoices i, LATERAL LoadGLEntries(i.GLTransactionID) e WHERE i.InvoiceID = $1
+$$;
+
+-- frmMCBClientTransactionAccounts: the corporate accounting transaction accounts, with the client's link to each
+-- (IsDefault, LinkIsDeleted; null when not linked).
+CREATE OR REPLACE FUNCTION MCB_LoadClientTransactionAccountsLinking(ClientID integer)
+RETURNS TABLE (TAcctID integer, TAcctName varchar, Description text, DefaultLinkToClient boolean, InterestBearing boolean, Interest numeric,
+  ACHOutputAccount boolean, SecDeposit boolean, IsCorpAcctTA boolean, IsDefault boolean, LinkIsDeleted boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT t.TAcctID, t.TAcctName::varchar, t.Description::text, t.DefaultLinkToClient, t.InterestBearing, t.Interest, t.ACHOutputAccount,
+    t.SecDeposit, t.IsCorpAcctTA, coalesce(l.IsDefault, false), l.IsDeleted
+  FROM TransactionAccounts t LEFT JOIN LinkClientToTransactionAccount l ON l.TAcctID = t.TAcctID AND l.ClientID = $1
+  WHERE NOT t.IsDeleted AND t.IsCorpAcctTA ORDER BY t.TAcctName
+$$;
