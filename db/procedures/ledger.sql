@@ -1059,3 +1059,13 @@ LANGUAGE sql STABLE AS $$
   FROM TransactionAccounts t LEFT JOIN LinkClientToTransactionAccount l ON l.TAcctID = t.TAcctID AND l.ClientID = $1
   WHERE NOT t.IsDeleted AND t.IsCorpAcctTA ORDER BY t.TAcctName
 $$;
+
+-- frmChangeCorpClientAccountingInfo: the client's liability accounts for its accounts payable GL account.
+CREATE OR REPLACE FUNCTION LoadAPAccounts(ClientID integer)
+RETURNS TABLE (AccountID integer, DisplayName text, AccountNumber varchar, AccountName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, coalesce(a.AccountNumber, '') || ' - ' || coalesce(a.AccountName, ''), a.AccountNumber, a.AccountName
+  FROM Accounts a JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID AND t.AccountType = 'Liability'
+  WHERE a.ClientID = $1 AND NOT coalesce(a.IsDeleted, false) AND NOT coalesce(a.Inactive, false)
+  ORDER BY a.AccountNumber
+$$;
