@@ -1069,3 +1069,16 @@ LANGUAGE sql STABLE AS $$
   WHERE a.ClientID = $1 AND NOT coalesce(a.IsDeleted, false) AND NOT coalesce(a.Inactive, false)
   ORDER BY a.AccountNumber
 $$;
+
+-- frmGLViewer: whether the GL transaction is a check (a payment posted it); column b.
+CREATE OR REPLACE FUNCTION IsCheckEntry(Source integer, GLTransactionID integer)
+RETURNS TABLE (b boolean) LANGUAGE sql STABLE AS $$
+  SELECT EXISTS (SELECT 1 FROM Payments p WHERE coalesce($2, 0) > 0 AND p.GLTransactionID = $2 AND NOT coalesce(p.IsDeleted, false))
+$$;
+
+-- frmBankManagement: the integration partners with their visibility.
+CREATE OR REPLACE FUNCTION LoadIntegrationPartners()
+RETURNS TABLE (IntegrationPartnerID integer, CompanyName varchar, Visibility varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT p.IntegrationPartnerID, p.CompanyName, p.Visibility FROM IntegrationPartners p ORDER BY p.CompanyName
+$$;
