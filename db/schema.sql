@@ -794,3 +794,94 @@ BEGIN
     EXECUTE format('ALTER TABLE %I ALTER COLUMN %I DROP NOT NULL', r.table_name, r.column_name);
   END LOOP;
 END $$;
+
+-- Tables that the program's SQL strings name and no group's procedures own: the import definitions'
+-- parameters, the upgrade and temporary file pieces, positive pay files, pictures and recordings of a
+-- work order or job, the third-party print vendors, their job assignments and orders, and the link
+-- tables the forms write directly.
+CREATE TABLE IF NOT EXISTS ImportTypes (
+  ImportTypeID serial PRIMARY KEY,
+  ImportTypeName varchar(100), TableName varchar(100), IdentityField varchar(100),
+  ImportTypeEnum integer NOT NULL DEFAULT 0,
+  IsDeleted boolean DEFAULT false
+);
+
+CREATE TABLE IF NOT EXISTS ImportParameters (
+  ImportParameterID serial PRIMARY KEY,
+  ImportTypeID integer NOT NULL,
+  ImportTable varchar(100), ImportColumnName varchar(100), ImportColDisplayName varchar(100),
+  DataType integer NOT NULL DEFAULT 0, DisplayOrder integer NOT NULL DEFAULT 0, DefaultNullValue varchar(100),
+  IsRequired boolean DEFAULT false, IsUnique boolean DEFAULT false, IsIdentity boolean DEFAULT false,
+  IsSecondaryKey boolean DEFAULT false, IsHidden boolean DEFAULT false, IsCombo boolean DEFAULT false,
+  AllowComboAdd boolean DEFAULT false, ComboTableIDField varchar(100), ComboTableDataField varchar(100), ComboTable varchar(100),
+  IsLinkField boolean DEFAULT false, LinkTableName varchar(100), LinkTableKeyName varchar(100), LinkTableFKName varchar(100)
+);
+
+CREATE TABLE IF NOT EXISTS UpgradeFiles (
+  ID serial PRIMARY KEY,
+  FileName varchar(255), RelativePath varchar(255), FileDate timestamp, FileVersion varchar(50), PackageVersion varchar(50),
+  FileBlob bytea
+);
+
+CREATE TABLE IF NOT EXISTS TempFiles (
+  ID serial PRIMARY KEY,
+  FileIdentifier varchar(255), Length integer NOT NULL DEFAULT 0, FilePieceIndex integer NOT NULL DEFAULT 0,
+  StartPosition integer NOT NULL DEFAULT 0, FileBlob bytea, DateCreated timestamp DEFAULT LOCALTIMESTAMP
+);
+
+CREATE TABLE IF NOT EXISTS PositivePayFiles (
+  ID serial PRIMARY KEY,
+  BankID integer NOT NULL DEFAULT 0, RunDate timestamp, FileName varchar(255), FileBlob bytea,
+  RolledBack boolean NOT NULL DEFAULT false, CreatedBy integer, DateCreated timestamp DEFAULT LOCALTIMESTAMP,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+CREATE TABLE IF NOT EXISTS PicsAndRecs (
+  PicRecID serial PRIMARY KEY,
+  PicRecType integer NOT NULL DEFAULT 0, RefType integer NOT NULL DEFAULT 0, RefID integer NOT NULL DEFAULT 0,
+  Caption varchar(255), FileName varchar(255), Author varchar(100), Version integer NOT NULL DEFAULT 1, FileBlob bytea,
+  CreatedBy integer, DateCreated timestamp DEFAULT LOCALTIMESTAMP, IsDeleted boolean NOT NULL DEFAULT false
+);
+
+CREATE TABLE IF NOT EXISTS ThirdPartyPrinters (
+  PrinterID serial PRIMARY KEY,
+  Name varchar(100) NOT NULL, URL varchar(255), StatusURL varchar(255), OrderLink varchar(255), PossibleStatuses text,
+  Active boolean NOT NULL DEFAULT true
+);
+
+CREATE TABLE IF NOT EXISTS ThirdPartyPrinterJobTypes (
+  JobTypeID serial PRIMARY KEY,
+  JobType varchar(100) NOT NULL
+);
+
+CREATE TABLE IF NOT EXISTS ThirdPartyPrinterAssignments (
+  AssignmentID serial PRIMARY KEY,
+  PrinterID integer NOT NULL, PrintJobType integer NOT NULL DEFAULT 0, AllowUserEdit boolean NOT NULL DEFAULT false
+);
+
+CREATE TABLE IF NOT EXISTS ThirdPartyPrintOrders (
+  OrderID serial PRIMARY KEY,
+  PrinterID integer NOT NULL DEFAULT 0, ClientID integer NOT NULL DEFAULT 0, JobTypeID integer NOT NULL DEFAULT 0,
+  Status varchar(255), OrderBLOB bytea, CreatedBy integer, DateCreated timestamp DEFAULT LOCALTIMESTAMP
+);
+
+CREATE TABLE IF NOT EXISTS Client_Reports (
+  ClientID integer NOT NULL, UserID integer NOT NULL, ReportID integer NOT NULL DEFAULT 0
+);
+
+CREATE TABLE IF NOT EXISTS LinkAccountToAccountCategory (
+  AccountID integer NOT NULL, AcctCategoryID integer NOT NULL
+);
+
+CREATE TABLE IF NOT EXISTS LinkClientContactGroupToWebItem (
+  ClientID integer NOT NULL, ItemType integer NOT NULL DEFAULT 0, ContactGroupID integer NOT NULL, ItemID integer NOT NULL DEFAULT 0
+);
+
+CREATE TABLE IF NOT EXISTS LinkClientPCtoArchitecturalFeeType (
+  FeeTypeID integer NOT NULL, ClientID integer NOT NULL, PostingCodeID integer NOT NULL DEFAULT 0
+);
+
+CREATE TABLE IF NOT EXISTS RecurringWOCategories (
+  CategoryID serial PRIMARY KEY,
+  Category varchar(100) NOT NULL
+);

@@ -833,3 +833,10 @@ LANGUAGE sql STABLE AS $$
          v.City::varchar, v.State::varchar, v.Zip::varchar, v.Country::varchar
   FROM Vendors v WHERE v.VendorID = $1
 $$;
+
+-- Maintenance: whether each work order has been invoiced by its maintenance company (the program joins
+-- SELECT ... FROM MaintenanceProblems p JOIN udfGetMaintCompanyInvoicedValue() mdi ON p.ProblemID = mdi.ProblemID).
+CREATE OR REPLACE FUNCTION udfGetMaintCompanyInvoicedValue() RETURNS TABLE (ProblemID integer, Invoiced boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT p.ProblemID, EXISTS (SELECT 1 FROM MaintenanceCompanyInvoices i WHERE i.ProblemID = p.ProblemID) FROM MaintenanceProblems p
+$$;
