@@ -3,3 +3,636 @@
 -- SELECT * FROM name(a, b), binding parameters by position; output parameters are read from the
 -- columns of the same name. Each is written from what its callers send and read. Loaded by
 -- db/setup.sh after db/schema.sql.
+
+-- frmUnitBillingParameters, frmBillingRecord: "EXEC LoadUnitBillingParameters" -> the parameters not deleted.
+CREATE OR REPLACE FUNCTION LoadUnitBillingParameters()
+RETURNS SETOF UnitBillingParameters LANGUAGE sql AS $$
+  SELECT * FROM UnitBillingParameters WHERE NOT IsDeleted ORDER BY Parameter, ParameterID;
+$$;
+
+-- frmUnitBillingParameters (Save): marks every parameter deleted before the list is written back.
+CREATE OR REPLACE FUNCTION MarkAllUnitBillingParametersAsDeleted(p_UserID integer)
+RETURNS integer LANGUAGE sql AS $$
+  UPDATE UnitBillingParameters SET IsDeleted = true;
+  SELECT 0;
+$$;
+
+-- frmUnitBillingParameters (Save): (name, ParameterID or 0 for a new one, user) -> the parameter kept.
+CREATE OR REPLACE FUNCTION SaveUnitBillingParameter(p_Parameter varchar, p_ParameterID integer, p_UserID integer)
+RETURNS integer LANGUAGE plpgsql AS $$
+DECLARE v_ID integer := COALESCE(p_ParameterID, 0);
+BEGIN
+  IF v_ID > 0 THEN
+    UPDATE UnitBillingParameters SET Parameter = p_Parameter, IsDeleted = false WHERE ParameterID = v_ID;
+  ELSE
+    INSERT INTO UnitBillingParameters (Parameter) VALUES (p_Parameter) RETURNING ParameterID INTO v_ID;
+  END IF;
+  RETURN v_ID;
+END $$;
+
+-- frmTransactionAccount, frmRentalUnitTransactionAccount: "EXEC LoadTransactionAccount taID" -> the account.
+CREATE OR REPLACE FUNCTION LoadTransactionAccount(p_TAcctID integer)
+RETURNS TABLE (TAcctID integer, TAcctName varchar, Description text, DefaultLinkToClient boolean, InterestBearing boolean,
+               Interest numeric(19,4), ACHOutputAccount boolean, SecDeposit boolean, IsCorpAcctTA boolean, SystemTAcctID varchar)
+LANGUAGE sql AS $$
+  SELECT t.TAcctID, t.TAcctName, t.Description, COALESCE(t.DefaultLinkToClient, false), COALESCE(t.InterestBearing, false),
+         COALESCE(t.Interest, 0), COALESCE(t.ACHOutputAccount, false), COALESCE(t.SecDeposit, false), COALESCE(t.IsCorpAcctTA, false), t.SystemTAcctID
+  FROM TransactionAccounts t WHERE t.TAcctID = p_TAcctID;
+$$;
+
+-- frmTransactionAccount, frmRentalUnitTransactionAccount (GetTAccountName): the account's name and number.
+CREATE OR REPLACE FUNCTION GetTransactionAccountInfo(p_TAcctID integer)
+RETURNS TABLE (TAcctID integer, TAcctName varchar, TAccountNumber varchar)
+LANGUAGE sql AS $$
+  SELECT t.TAcctID, t.TAcctName, lpad(t.TAcctID::text, 2, '0')::varchar FROM TransactionAccounts t WHERE t.TAcctID = p_TAcctID;
+$$;
+
+-- frmTransactionAccount, frmRentalUnitTransactionAccount: "EXEC LoadUnitTransactionAccountDetails unitAccountID, taID"
+-- -> the account's entries in posting order, each with the amount applied to or from it and the
+-- name of the home's furthest open delinquency stage.
+CREATE OR REPLACE FUNCTION LoadUnitTransactionAccountDetails(p_UnitAccountID integer, p_TAcctID integer)
+RETURNS TABLE (ARTransactionID integer, PostingDate timestamp, PostingCodeID integer, Amount numeric(19,4), Description varchar,
+               UnitAccountID integer, TAcctID integer, ClientID integer, GLTransactionID integer, PaymentType integer, RefNumber varchar,
+               Source integer, BatchID integer, SplitLinkID integer, Reversed boolean, ReversalID integer, ChangedID integer,
+               ShowReversal boolean, Refund boolean, RefundInvoiceID integer, ARBasis integer, ACH boolean, ACHDefID integer,
+               InterestApplied boolean, IsInterest boolean, SupportingText text, CCID integer, InDispute boolean, DelinquencyID integer,
+               AppliedAmount numeric(19,4), PartialCreditReversal boolean, PartialReversalID integer, PartiallyReversed boolean,
+               LockboxRecordID integer, QUAVENOLockboxType integer, MaxDelStageName varchar)
+LANGUAGE sql AS $$
+  SELECT a.ARTransactionID, a.PostingDate, a.PostingCodeID, a.Amount, a.Description, a.UnitAccountID, a.TAcctID, a.ClientID,
+         COALESCE(a.GLTransactionID, 0), COALESCE(a.PaymentType, 0), a.RefNumber, COALESCE(a.Source, 0), COALESCE(a.BatchID, 0),
+         COALESCE(a.SplitLinkID, 0), COALESCE(a.Reversed, false), COALESCE(a.ReversalID, 0), COALESCE(a.ChangedID, 0),
+         COALESCE(a.ShowReversal, false), COALESCE(a.Refund, false), COALESCE(a.RefundInvoiceID, 0), COALESCE(a.ARBasis, 0),
+         COALESCE(a.ACH, false), COALESCE(a.ACHDefID, 0), COALESCE(a.InterestApplied, false), COALESCE(a.IsInterest, false),
+         a.SupportingText, COALESCE(a.CCID, 0), COALESCE(a.InDispute, false), COALESCE(a.DelinquencyID, 0),
+         COALESCE((SELECT sum(ap.Amount) FROM AppliedPayments ap
+                   WHERE (ap.ARTransChargeID = a.ARTransactionID OR ap.ARTransPaymentID = a.ARTransactionID)
+                     AND NOT COALESCE(ap.Reversed, false) AND NOT COALESCE(ap.IsDeleted, false)), 0)::numeric(19,4),
+         COALESCE(a.PartialCreditReversal, false), COALESCE(a.PartialReversalID, 0), COALESCE(a.PartiallyReversed, false),
+         COALESCE(a.LockboxRecordID, 0), COALESCE(a.QUAVENOLockboxType, 0),
+         COALESCE((SELECT s.StageName FROM Delinquencies d JOIN DelinquencyStages s ON s.StageID = d.StageID
+                   WHERE d.UnitAccountID = p_UnitAccountID AND COALESCE(d.Closed, 0) = 0 AND NOT COALESCE(d.IsDeleted, false)
+                   ORDER BY s.DisplayOrder DESC NULLS LAST LIMIT 1), '')::varchar
+  FROM ARTransactions a
+  WHERE a.UnitAccountID = p_UnitAccountID AND a.TAcctID = p_TAcctID AND NOT COALESCE(a.IsDeleted, false)
+  ORDER BY a.PostingDate, a.ARTransactionID;
+$$;
+
+-- StatementDefinition.Save: (StatementDefID or 0, ClientID, Name, BankID, IncludeCoupons, EmployeeID; @NewID read back)
+-- -> writes the definition; an existing one's account links are cleared, SaveStatementTAID adds them again.
+CREATE OR REPLACE FUNCTION SaveStatementDefinition(p_StatementDefID integer, p_ClientID integer, p_Name varchar, p_BankID integer,
+                                                   p_IncludeCoupons boolean, p_EmployeeID integer)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE v_ID integer := COALESCE(p_StatementDefID, 0);
+BEGIN
+  IF v_ID > 0 THEN
+    UPDATE StatementDefinitions SET ClientID = p_ClientID, Name = p_Name, BankID = p_BankID, IncludeCoupons = p_IncludeCoupons,
+           ModifiedBy = p_EmployeeID, LastModified = LOCALTIMESTAMP WHERE StatementDefID = v_ID;
+    DELETE FROM StatementDefinitionTAs WHERE StatementDefID = v_ID;
+  ELSE
+    INSERT INTO StatementDefinitions (ClientID, Name, BankID, IncludeCoupons, ModifiedBy, LastModified)
+    VALUES (p_ClientID, p_Name, p_BankID, p_IncludeCoupons, p_EmployeeID, LOCALTIMESTAMP) RETURNING StatementDefID INTO v_ID;
+  END IF;
+  RETURN QUERY SELECT v_ID;
+END $$;
+
+-- StatementDefinition.Save: links one transaction account to the definition.
+CREATE OR REPLACE FUNCTION SaveStatementTAID(p_StatementDefID integer, p_TransactionAccountID integer)
+RETURNS integer LANGUAGE sql AS $$
+  INSERT INTO StatementDefinitionTAs (StatementDefID, TAID) VALUES (p_StatementDefID, p_TransactionAccountID);
+  SELECT p_StatementDefID;
+$$;
+
+-- frmStatementDefinition: "EXEC LoadStatementDefinition id" -> one row per linked account (header on each row).
+CREATE OR REPLACE FUNCTION LoadStatementDefinition(p_StatementDefID integer)
+RETURNS TABLE (StatementDefID integer, ClientID integer, Name varchar, BankID integer, IncludeCoupons boolean, TAID integer)
+LANGUAGE sql AS $$
+  SELECT d.StatementDefID, d.ClientID, d.Name, d.BankID, COALESCE(d.IncludeCoupons, false), t.TAID
+  FROM StatementDefinitions d LEFT JOIN StatementDefinitionTAs t ON t.StatementDefID = d.StatementDefID
+  WHERE d.StatementDefID = p_StatementDefID AND NOT COALESCE(d.IsDeleted, false)
+  ORDER BY t.TAID;
+$$;
+
+-- frmAREntry (LoadNewPayment's auto-apply): "EXEC LoadOpenCharges taID, unitAccountID" -> the account's charges
+-- not fully paid, with their code's precedence and auto-apply flag and the total applied to each (TotalAP).
+CREATE OR REPLACE FUNCTION LoadOpenCharges(p_TAcctID integer, p_UnitAccountID integer)
+RETURNS TABLE (ARTransactionID integer, PostingDate timestamp, PostingCodeID integer, Amount numeric(19,4), Description varchar,
+               UnitAccountID integer, TAcctID integer, ClientID integer, GLTransactionID integer, PaymentType integer, RefNumber varchar,
+               Source integer, BatchID integer, SplitLinkID integer, Reversed boolean, ReversalID integer, ChangedID integer,
+               Refund boolean, RefundInvoiceID integer, ARBasis integer, ACH boolean, ACHDefID integer, CCID integer,
+               InDispute boolean, DelinquencyID integer, DateCreated timestamp, PostingCode varchar, PostingCodeType integer,
+               Precedence integer, AutoApplyFlag boolean, TotalAP numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT * FROM (
+    SELECT a.ARTransactionID, a.PostingDate, a.PostingCodeID, a.Amount, a.Description, a.UnitAccountID, a.TAcctID, a.ClientID,
+           COALESCE(a.GLTransactionID, 0), COALESCE(a.PaymentType, 0), a.RefNumber, COALESCE(a.Source, 0), COALESCE(a.BatchID, 0),
+           COALESCE(a.SplitLinkID, 0), COALESCE(a.Reversed, false), COALESCE(a.ReversalID, 0), COALESCE(a.ChangedID, 0),
+           COALESCE(a.Refund, false), COALESCE(a.RefundInvoiceID, 0), COALESCE(a.ARBasis, 0), COALESCE(a.ACH, false),
+           COALESCE(a.ACHDefID, 0), COALESCE(a.CCID, 0), COALESCE(a.InDispute, false), COALESCE(a.DelinquencyID, 0), a.DateCreated,
+           pc.PostingCode, COALESCE(pc.Type, 0), COALESCE(pc.Precedence, 0), COALESCE(pc.AutoApplyFlag, false),
+           COALESCE((SELECT sum(ap.Amount) FROM AppliedPayments ap WHERE ap.ARTransChargeID = a.ARTransactionID
+                     AND NOT COALESCE(ap.Reversed, false) AND NOT COALESCE(ap.IsDeleted, false)), 0)::numeric(19,4) AS TotalAP
+    FROM ARTransactions a LEFT JOIN PostingCodes pc ON pc.PostingCodeID = a.PostingCodeID
+    WHERE a.TAcctID = p_TAcctID AND a.UnitAccountID = p_UnitAccountID AND a.Amount > 0 AND COALESCE(pc.Type, 0) = 0
+      AND NOT COALESCE(a.Reversed, false) AND COALESCE(a.ReversalID, 0) = 0 AND NOT COALESCE(a.IsDeleted, false)) c
+  WHERE c.Amount - c.TotalAP > 0
+  ORDER BY c.PostingDate, c.ARTransactionID;
+$$;
+
+-- frmAREntry, frmAREntryCOE (LoadCharges): "EXEC LoadAppliedAndOpenCharges taID, unitAccountID, paymentID" -> the charges
+-- still open or paid by this payment: TotalPaymentAP what this payment applied, TotalAP all applied, TotalOtherPaymentAP
+-- what other payments applied.
+CREATE OR REPLACE FUNCTION LoadAppliedAndOpenCharges(p_TAcctID integer, p_UnitAccountID integer, p_PaymentID integer)
+RETURNS TABLE (ARTransactionID integer, PostingDate timestamp, PostingCodeID integer, Amount numeric(19,4), Description varchar,
+               UnitAccountID integer, TAcctID integer, ClientID integer, GLTransactionID integer, PaymentType integer, RefNumber varchar,
+               Source integer, BatchID integer, SplitLinkID integer, Reversed boolean, ReversalID integer, ChangedID integer,
+               Refund boolean, RefundInvoiceID integer, ARBasis integer, ACH boolean, ACHDefID integer, CCID integer,
+               InDispute boolean, DelinquencyID integer, DateCreated timestamp, PostingCode varchar, PostingCodeType integer,
+               Precedence integer, AutoApplyFlag boolean, TotalAP numeric(19,4), TotalPaymentAP numeric(19,4), TotalOtherPaymentAP numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT * FROM (
+    SELECT a.ARTransactionID, a.PostingDate, a.PostingCodeID, a.Amount, a.Description, a.UnitAccountID, a.TAcctID, a.ClientID,
+           COALESCE(a.GLTransactionID, 0), COALESCE(a.PaymentType, 0), a.RefNumber, COALESCE(a.Source, 0), COALESCE(a.BatchID, 0),
+           COALESCE(a.SplitLinkID, 0), COALESCE(a.Reversed, false), COALESCE(a.ReversalID, 0), COALESCE(a.ChangedID, 0),
+           COALESCE(a.Refund, false), COALESCE(a.RefundInvoiceID, 0), COALESCE(a.ARBasis, 0), COALESCE(a.ACH, false),
+           COALESCE(a.ACHDefID, 0), COALESCE(a.CCID, 0), COALESCE(a.InDispute, false), COALESCE(a.DelinquencyID, 0), a.DateCreated,
+           pc.PostingCode, COALESCE(pc.Type, 0), COALESCE(pc.Precedence, 0), COALESCE(pc.AutoApplyFlag, false),
+           COALESCE(s.TotalAP, 0)::numeric(19,4) AS TotalAP, COALESCE(s.ThisAP, 0)::numeric(19,4) AS TotalPaymentAP,
+           (COALESCE(s.TotalAP, 0) - COALESCE(s.ThisAP, 0))::numeric(19,4)
+    FROM ARTransactions a LEFT JOIN PostingCodes pc ON pc.PostingCodeID = a.PostingCodeID
+    LEFT JOIN LATERAL (SELECT sum(ap.Amount) AS TotalAP, sum(CASE WHEN ap.ARTransPaymentID = p_PaymentID THEN ap.Amount END) AS ThisAP
+                       FROM AppliedPayments ap WHERE ap.ARTransChargeID = a.ARTransactionID
+                         AND NOT COALESCE(ap.Reversed, false) AND NOT COALESCE(ap.IsDeleted, false)) s ON true
+    WHERE a.TAcctID = p_TAcctID AND a.UnitAccountID = p_UnitAccountID AND a.Amount > 0 AND COALESCE(pc.Type, 0) = 0
+      AND NOT COALESCE(a.Reversed, false) AND COALESCE(a.ReversalID, 0) = 0 AND NOT COALESCE(a.IsDeleted, false)) c
+  WHERE c.Amount - c.TotalAP > 0 OR c.TotalPaymentAP <> 0
+  ORDER BY c.PostingDate, c.ARTransactionID;
+$$;
+
+-- frmAREntry: "EXEC [LoadOpenChargeApplications] taID, unitAccountID" -> the applications standing on the account's
+-- charges (ARTransactionID = the charge), with the payment's last reversal date and the charge's posting date.
+CREATE OR REPLACE FUNCTION LoadOpenChargeApplications(p_TAcctID integer, p_UnitAccountID integer)
+RETURNS TABLE (ID integer, ARTransactionID integer, ARTransChargeID integer, ARTransPaymentID integer, Amount numeric(19,4),
+               GLTransactionID integer, PostingDate timestamp, LastReversalDate timestamp, OrigPostingDate timestamp)
+LANGUAGE sql AS $$
+  SELECT ap.ID, ap.ARTransChargeID, ap.ARTransChargeID, ap.ARTransPaymentID, ap.Amount::numeric(19,4), COALESCE(ap.GLTransactionID, 0),
+         ap.PostingDate,
+         (SELECT max(r.ReversalDate) FROM AppliedPayments r WHERE r.ARTransPaymentID = ap.ARTransPaymentID AND r.Reversed),
+         c.PostingDate
+  FROM AppliedPayments ap JOIN ARTransactions c ON c.ARTransactionID = ap.ARTransChargeID
+  WHERE c.TAcctID = p_TAcctID AND c.UnitAccountID = p_UnitAccountID
+    AND NOT COALESCE(ap.Reversed, false) AND NOT COALESCE(ap.IsDeleted, false)
+  ORDER BY ap.ID;
+$$;
+
+-- frmAREntry: "EXEC [GetLastApplicationReversalDate] artID" (scalar) -> the last time an application of it was reversed.
+CREATE OR REPLACE FUNCTION GetLastApplicationReversalDate(p_ARTransactionID integer)
+RETURNS timestamp LANGUAGE sql AS $$
+  SELECT max(ReversalDate) FROM AppliedPayments
+  WHERE (ARTransPaymentID = p_ARTransactionID OR ARTransChargeID = p_ARTransactionID) AND Reversed;
+$$;
+
+-- frmViewARTransactionRecord: "EXEC LoadPayments chargeID" -> the payments applied to this charge, with the amount each applied.
+CREATE OR REPLACE FUNCTION LoadPayments(p_ARTransactionID integer)
+RETURNS TABLE (ARTransPaymentID integer, PostingDate timestamp, Description varchar, PaymentType integer, Amount numeric(19,4), Applied numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT p.ARTransactionID, p.PostingDate, p.Description, COALESCE(p.PaymentType, 0), p.Amount, sum(ap.Amount)::numeric(19,4)
+  FROM AppliedPayments ap JOIN ARTransactions p ON p.ARTransactionID = ap.ARTransPaymentID
+  WHERE ap.ARTransChargeID = p_ARTransactionID AND NOT COALESCE(ap.Reversed, false) AND NOT COALESCE(ap.IsDeleted, false)
+  GROUP BY p.ARTransactionID, p.PostingDate, p.Description, p.PaymentType, p.Amount
+  ORDER BY p.PostingDate, p.ARTransactionID;
+$$;
+
+-- frmViewARTransactionRecord: "EXEC LoadCharges paymentID" -> the charges this payment was applied to: the charge's
+-- open balance, what this payment applied, when, and when the application was made.
+CREATE OR REPLACE FUNCTION LoadCharges(p_ARTransactionID integer)
+RETURNS TABLE (ARTransactionID integer, PostingDate timestamp, PostingCode varchar, Description varchar, Amount numeric(19,4),
+               Balance numeric(19,4), Applied numeric(19,4), AppliedDate timestamp, ApplicationCreated timestamp)
+LANGUAGE sql AS $$
+  SELECT c.ARTransactionID, c.PostingDate, pc.PostingCode, c.Description, c.Amount,
+         (c.Amount - COALESCE((SELECT sum(o.Amount) FROM AppliedPayments o WHERE o.ARTransChargeID = c.ARTransactionID
+                                AND NOT COALESCE(o.Reversed, false) AND NOT COALESCE(o.IsDeleted, false)), 0))::numeric(19,4),
+         sum(ap.Amount)::numeric(19,4), max(ap.PostingDate), max(ap.DateCreated)
+  FROM AppliedPayments ap JOIN ARTransactions c ON c.ARTransactionID = ap.ARTransChargeID
+  LEFT JOIN PostingCodes pc ON pc.PostingCodeID = c.PostingCodeID
+  WHERE ap.ARTransPaymentID = p_ARTransactionID AND NOT COALESCE(ap.Reversed, false) AND NOT COALESCE(ap.IsDeleted, false)
+  GROUP BY c.ARTransactionID, c.PostingDate, pc.PostingCode, c.Description, c.Amount
+  ORDER BY c.PostingDate, c.ARTransactionID;
+$$;
+
+-- frmViewARTransactionRecord: "EXEC LoadRefundCharges refundID" -> the charges a refund was applied to (as LoadCharges).
+CREATE OR REPLACE FUNCTION LoadRefundCharges(p_ARTransactionID integer)
+RETURNS TABLE (ARTransactionID integer, PostingDate timestamp, PostingCode varchar, Description varchar, Amount numeric(19,4),
+               Balance numeric(19,4), Applied numeric(19,4), AppliedDate timestamp, ApplicationCreated timestamp)
+LANGUAGE sql AS $$
+  SELECT * FROM LoadCharges(p_ARTransactionID);
+$$;
+
+-- frmViewARTransactionRecord: "EXEC LoadRelatedTransactions artID" -> the entries that reverse, are reversed by,
+-- changed or were split with this one, each with its relationship.
+CREATE OR REPLACE FUNCTION LoadRelatedTransactions(p_ARTransactionID integer)
+RETURNS TABLE (ARTransactionID integer, PostingDate timestamp, Description varchar, Amount numeric(19,4), Relationship varchar)
+LANGUAGE sql AS $$
+  SELECT r.ARTransactionID, r.PostingDate, r.Description, r.Amount,
+         (CASE WHEN r.ARTransactionID = t.ReversalID OR r.ReversalID = t.ARTransactionID THEN 'Reversal'
+               WHEN r.ARTransactionID = t.PartialReversalID OR r.PartialReversalID = t.ARTransactionID THEN 'Partial Reversal'
+               WHEN r.ARTransactionID = t.ChangedID OR r.ChangedID = t.ARTransactionID THEN 'Changed'
+               ELSE 'Split' END)::varchar
+  FROM ARTransactions t JOIN ARTransactions r ON r.ARTransactionID <> t.ARTransactionID
+   AND ((COALESCE(t.ReversalID, 0) > 0 AND r.ARTransactionID = t.ReversalID) OR r.ReversalID = t.ARTransactionID
+     OR (COALESCE(t.PartialReversalID, 0) > 0 AND r.ARTransactionID = t.PartialReversalID) OR r.PartialReversalID = t.ARTransactionID
+     OR (COALESCE(t.ChangedID, 0) > 0 AND r.ARTransactionID = t.ChangedID) OR r.ChangedID = t.ARTransactionID
+     OR (COALESCE(t.SplitLinkID, 0) > 0 AND r.SplitLinkID = t.SplitLinkID))
+  WHERE t.ARTransactionID = p_ARTransactionID AND NOT COALESCE(r.IsDeleted, false)
+  ORDER BY r.PostingDate, r.ARTransactionID;
+$$;
+
+-- frmViewARTransactionRecord: "EXEC LoadGLEntries glTransactionID" -> the ledger lines of the GL transaction.
+CREATE OR REPLACE FUNCTION LoadGLEntries(p_GLTransactionID integer)
+RETURNS TABLE (GLID integer, PostingDate timestamp, AccountID integer, AccountName varchar, CostCenterName varchar, Description varchar,
+               Debit boolean, Amount numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT g.GLID, g.PostingDate, g.AccountID, a.AccountName::varchar, cc.CostCenterName::varchar, g.Description, COALESCE(g.Debit, false), g.Amount
+  FROM GeneralLedger g LEFT JOIN Accounts a ON a.AccountID = g.AccountID LEFT JOIN CostCenters cc ON cc.CostCenterID = g.CostCenterID
+  WHERE g.TransactionID = p_GLTransactionID AND COALESCE(p_GLTransactionID, 0) > 0 AND NOT COALESCE(g.IsDeleted, false)
+  ORDER BY g.Debit DESC, g.GLID;
+$$;
+
+-- frmViewARTransactionRecord (a refund): "EXEC LoadGLEntriesForInvoice invoiceID" -> the ledger lines of the refund invoice.
+CREATE OR REPLACE FUNCTION LoadGLEntriesForInvoice(p_InvoiceID integer)
+RETURNS TABLE (GLID integer, PostingDate timestamp, AccountID integer, AccountName varchar, CostCenterName varchar, Description varchar,
+               Debit boolean, Amount numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT e.* FROM Invoices i, LATERAL LoadGLEntries(i.GLTransactionID) e WHERE i.InvoiceID = p_InvoiceID;
+$$;
+
+-- frmViewARTransactionRecord: "EXEC LoadAppliedInterest chargeID" -> the interest charged on this entry.
+CREATE OR REPLACE FUNCTION LoadAppliedInterest(p_ARTransactionID integer)
+RETURNS TABLE (ARTransactionID integer, PostingDate timestamp, Description varchar, Interest numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT i.ARTransactionID, COALESCE(i.PostingDate, ai.ProcessingDate), i.Description, ai.Amount::numeric(19,4)
+  FROM AppliedInterest ai LEFT JOIN ARTransactions i ON i.ARTransactionID = ai.InterestARTransactionID
+  WHERE ai.ARTransactionID = p_ARTransactionID AND NOT ai.IsDeleted
+  ORDER BY ai.ProcessingDate, ai.ID;
+$$;
+
+-- frmViewARTransactionRecord: "EXEC LoadAppliedInterestCharges interestID" -> the charges this interest entry was
+-- charged on, with the interest on each.
+CREATE OR REPLACE FUNCTION LoadAppliedInterestCharges(p_ARTransactionID integer)
+RETURNS TABLE (ARTransactionID integer, PostingDate timestamp, Description varchar, Amount numeric(19,4), Interest numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT c.ARTransactionID, c.PostingDate, c.Description, c.Amount, ai.Amount::numeric(19,4)
+  FROM AppliedInterest ai JOIN ARTransactions c ON c.ARTransactionID = ai.ARTransactionID
+  WHERE ai.InterestARTransactionID = p_ARTransactionID AND NOT ai.IsDeleted
+  ORDER BY c.PostingDate, c.ARTransactionID;
+$$;
+
+-- frmViewARTransactionRecord: "EXEC IsValidQUAVENOTransactions artID" (scalar) -> whether the entry came in from the lockbox.
+CREATE OR REPLACE FUNCTION IsValidQUAVENOTransactions(p_ARTransactionID integer)
+RETURNS boolean LANGUAGE sql AS $$
+  SELECT EXISTS (SELECT 1 FROM ARTransactions WHERE ARTransactionID = p_ARTransactionID
+                 AND COALESCE(LockboxRecordID, 0) > 0 AND COALESCE(QUAVENOLockboxType, 0) > 0);
+$$;
+
+-- frmAREntry (Save of a changed entry): "EXEC [UpdateARTransaction] id, paymentType, ref, description, refundInvoiceID,
+-- ach (1/0), achDefID, inDispute (1/0), notation, userID" -> writes the entry's details.
+CREATE OR REPLACE FUNCTION UpdateARTransaction(p_ARTransactionID integer, p_PaymentType integer, p_RefNumber varchar, p_Description varchar,
+                                               p_RefundInvoiceID integer, p_ACH integer, p_ACHDefID integer, p_InDispute integer,
+                                               p_Notation text, p_UserID integer)
+RETURNS integer LANGUAGE sql AS $$
+  UPDATE ARTransactions SET PaymentType = p_PaymentType, RefNumber = p_RefNumber, Description = p_Description,
+         RefundInvoiceID = COALESCE(p_RefundInvoiceID, 0), ACH = COALESCE(p_ACH, 0) <> 0, ACHDefID = COALESCE(p_ACHDefID, 0),
+         InDispute = COALESCE(p_InDispute, 0) <> 0, SupportingText = p_Notation, ModifiedBy = p_UserID, LastModified = LOCALTIMESTAMP
+  WHERE ARTransactionID = p_ARTransactionID;
+  SELECT p_ARTransactionID;
+$$;
+
+-- frmAREntry, frmTransactionAccount (reversing an application): (appliedPaymentID, reversal date, userID) -> the
+-- application is reversed on that date and its charge is open again.
+CREATE OR REPLACE FUNCTION ClearAppliedPaymentByAppliedPaymentID(p_APID integer, p_InputPostingDate timestamp, p_UserID integer)
+RETURNS integer LANGUAGE sql AS $$
+  UPDATE AppliedPayments SET Reversed = true, ReversalDate = COALESCE(p_InputPostingDate, LOCALTIMESTAMP), ModifiedBy = p_UserID,
+         LastModified = LOCALTIMESTAMP WHERE ID = p_APID;
+  UPDATE ARTransactions SET FullyApplied = false, FullyAppliedDate = NULL
+  WHERE ARTransactionID IN (SELECT ARTransChargeID FROM AppliedPayments WHERE ID = p_APID);
+  SELECT p_APID;
+$$;
+
+-- frmTransactionAccount (partial reversal): (appliedPaymentID, reversal date, amount to keep, userID) -> the application
+-- is reversed and the kept amount applied again from that date.
+CREATE OR REPLACE FUNCTION ClearAndRepostAppliedPaymentByAppliedPaymentID(p_APID integer, p_InputPostingDate timestamp, p_Amount numeric, p_UserID integer)
+RETURNS integer LANGUAGE plpgsql AS $$
+DECLARE v_ID integer;
+BEGIN
+  PERFORM ClearAppliedPaymentByAppliedPaymentID(p_APID, p_InputPostingDate, p_UserID);
+  IF COALESCE(p_Amount, 0) <> 0 THEN
+    INSERT INTO AppliedPayments (ARTransChargeID, ARTransPaymentID, Amount, PostingDate, Reversed, ApplicationType, CreatedBy, DateCreated)
+    SELECT ARTransChargeID, ARTransPaymentID, p_Amount, COALESCE(p_InputPostingDate, LOCALTIMESTAMP), false, ApplicationType, p_UserID, LOCALTIMESTAMP
+    FROM AppliedPayments WHERE ID = p_APID RETURNING ID INTO v_ID;
+  END IF;
+  RETURN COALESCE(v_ID, 0);
+END $$;
+
+-- frmAREntry, frmTransactionAccount (auto close): (DelinquencyID, UserID) -> the delinquency is closed today.
+CREATE OR REPLACE FUNCTION CloseDelinquency(p_DelinquencyID integer, p_UserID integer)
+RETURNS integer LANGUAGE sql AS $$
+  UPDATE Delinquencies SET Closed = 1, DateClosed = LOCALTIMESTAMP, ModifiedBy = p_UserID, LastModified = LOCALTIMESTAMP
+  WHERE DelinquencyID = p_DelinquencyID;
+  SELECT p_DelinquencyID;
+$$;
+
+-- frmTransactionAccount: "EXEC [LoadDelinquencyOpenProcesses] clientID, unitAccountID" -> the home's open delinquencies,
+-- each with the balance still owed on its transaction account (all accounts when it names none) and its stage's AutoClose.
+CREATE OR REPLACE FUNCTION LoadDelinquencyOpenProcesses(p_ClientID integer, p_UnitAccountID integer)
+RETURNS TABLE (DelinquencyID integer, ProcessID integer, StageID integer, StageName varchar, TAcctID integer,
+               DelinquentAmount numeric(19,4), AutoClose boolean)
+LANGUAGE sql AS $$
+  SELECT d.DelinquencyID, d.ProcessID, d.StageID, s.StageName, COALESCE(d.TAcctID, 0),
+         GREATEST(COALESCE((SELECT sum(a.Amount) FROM ARTransactions a WHERE a.UnitAccountID = d.UnitAccountID
+                            AND (COALESCE(d.TAcctID, 0) = 0 OR a.TAcctID = d.TAcctID) AND NOT COALESCE(a.IsDeleted, false)), 0), 0)::numeric(19,4),
+         COALESCE(s.AutoClose, false)
+  FROM Delinquencies d LEFT JOIN DelinquencyStages s ON s.StageID = d.StageID
+  WHERE d.UnitAccountID = p_UnitAccountID AND (COALESCE(p_ClientID, 0) = 0 OR d.ClientID = p_ClientID)
+    AND COALESCE(d.Closed, 0) = 0 AND NOT COALESCE(d.IsDeleted, false)
+  ORDER BY d.DelinquencyID;
+$$;
+
+-- frmAREntry: "EXEC [LoadDelinquencyOpenProcessesByUnitAccount] unitAccountID, clientID" -> as LoadDelinquencyOpenProcesses.
+CREATE OR REPLACE FUNCTION LoadDelinquencyOpenProcessesByUnitAccount(p_UnitAccountID integer, p_ClientID integer)
+RETURNS TABLE (DelinquencyID integer, ProcessID integer, StageID integer, StageName varchar, TAcctID integer,
+               DelinquentAmount numeric(19,4), AutoClose boolean)
+LANGUAGE sql AS $$
+  SELECT * FROM LoadDelinquencyOpenProcesses(p_ClientID, p_UnitAccountID);
+$$;
+
+-- frmTransactionAccounts (Delete): "EXEC DeleteTransactionAccount taID, userID" -> the account is flagged deleted.
+CREATE OR REPLACE FUNCTION DeleteTransactionAccount(p_TAcctID integer, p_UserID integer)
+RETURNS integer LANGUAGE sql AS $$
+  UPDATE TransactionAccounts SET IsDeleted = true, ModifiedBy = p_UserID, LastModified = LOCALTIMESTAMP WHERE TAcctID = p_TAcctID;
+  SELECT p_TAcctID;
+$$;
+
+-- frmTransactionAccounts (Save, the default link changed): "EXEC UpdateTAcctLinks taID, True|False, userID" -> an account
+-- linked by default gets a link for every client that has none.
+CREATE OR REPLACE FUNCTION UpdateTAcctLinks(p_TAcctID integer, p_DefaultLinkToClient boolean, p_UserID integer)
+RETURNS integer LANGUAGE sql AS $$
+  INSERT INTO LinkClientToTransactionAccount (ClientID, TAcctID, IsDefault, IsDeleted, ModifiedBy, LastModified)
+  SELECT c.ClientID, p_TAcctID, false, false, p_UserID, LOCALTIMESTAMP FROM Clients c
+  WHERE p_DefaultLinkToClient AND NOT EXISTS (SELECT 1 FROM LinkClientToTransactionAccount l WHERE l.ClientID = c.ClientID AND l.TAcctID = p_TAcctID);
+  SELECT p_TAcctID;
+$$;
+
+-- frmClientTransactionAccounts: "EXEC LoadClientTransactionAccountsLinking clientID" -> every transaction account with
+-- the client's link to it (LinkID 0 where there is none).
+CREATE OR REPLACE FUNCTION LoadClientTransactionAccountsLinking(p_ClientID integer)
+RETURNS TABLE (TAcctID integer, TAcctName varchar, Description text, DefaultLinkToClient boolean, InterestBearing boolean, Interest numeric(19,4),
+               ACHOutputAccount boolean, SecDeposit boolean, IsCorpAcctTA boolean, IsDefault boolean, LinkID integer, LinkIsDeleted boolean)
+LANGUAGE sql AS $$
+  SELECT t.TAcctID, t.TAcctName, t.Description, COALESCE(t.DefaultLinkToClient, false), COALESCE(t.InterestBearing, false), COALESCE(t.Interest, 0),
+         COALESCE(t.ACHOutputAccount, false), COALESCE(t.SecDeposit, false), COALESCE(t.IsCorpAcctTA, false),
+         COALESCE(l.IsDefault, false) AND NOT COALESCE(l.IsDeleted, false), COALESCE(l.LinkID, 0), COALESCE(l.IsDeleted, false)
+  FROM TransactionAccounts t
+  LEFT JOIN LATERAL (SELECT * FROM LinkClientToTransactionAccount x WHERE x.ClientID = p_ClientID AND x.TAcctID = t.TAcctID
+                     ORDER BY x.IsDeleted, x.LinkID LIMIT 1) l ON true
+  WHERE NOT COALESCE(t.IsDeleted, false)
+  ORDER BY t.TAcctName;
+$$;
+
+-- frmClientTransactionAccounts (Save): (clientID, taID, isDefault 1/0, isLinked 1/0, userID) -> the client's link row.
+CREATE OR REPLACE FUNCTION UpdateClientTransactionAccountLink(p_ClientID integer, p_TAcctID integer, p_IsDefault integer, p_IsLinked integer, p_UserID integer)
+RETURNS integer LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE LinkClientToTransactionAccount SET IsDefault = COALESCE(p_IsDefault, 0) <> 0, IsDeleted = COALESCE(p_IsLinked, 0) = 0,
+         ModifiedBy = p_UserID, LastModified = LOCALTIMESTAMP
+  WHERE ClientID = p_ClientID AND TAcctID = p_TAcctID;
+  IF NOT FOUND THEN
+    INSERT INTO LinkClientToTransactionAccount (ClientID, TAcctID, IsDefault, IsDeleted, ModifiedBy, LastModified)
+    VALUES (p_ClientID, p_TAcctID, COALESCE(p_IsDefault, 0) <> 0, COALESCE(p_IsLinked, 0) = 0, p_UserID, LOCALTIMESTAMP);
+  END IF;
+  RETURN p_TAcctID;
+END $$;
+
+-- frmCouponLayout, frmStatementLayouts: "EXEC GetPrinterAdjustments docType, printerName" -> the printer's offsets.
+CREATE OR REPLACE FUNCTION GetPrinterAdjustments(p_DocType integer, p_Name varchar)
+RETURNS SETOF PrinterSettings LANGUAGE sql AS $$
+  SELECT * FROM PrinterSettings WHERE DocType = p_DocType AND Name = p_Name ORDER BY PrinterSettingID;
+$$;
+
+-- frmCouponLayout, frmStatementLayouts: "EXEC SavePrinterAdjustments docType, printerName, upDown, rightLeft, font, userID".
+CREATE OR REPLACE FUNCTION SavePrinterAdjustments(p_DocType integer, p_Name varchar, p_AdjUpDown integer, p_AdjRightLeft integer,
+                                                  p_AdjFont integer, p_UserID integer)
+RETURNS integer LANGUAGE plpgsql AS $$
+DECLARE v_ID integer;
+BEGIN
+  UPDATE PrinterSettings SET AdjUpDown = p_AdjUpDown, AdjRightLeft = p_AdjRightLeft, AdjFont = p_AdjFont, ModifiedBy = p_UserID,
+         LastModified = LOCALTIMESTAMP
+  WHERE DocType = p_DocType AND Name = p_Name RETURNING PrinterSettingID INTO v_ID;
+  IF v_ID IS NULL THEN
+    INSERT INTO PrinterSettings (DocType, Name, AdjUpDown, AdjRightLeft, AdjFont, ModifiedBy, LastModified)
+    VALUES (p_DocType, p_Name, p_AdjUpDown, p_AdjRightLeft, p_AdjFont, p_UserID, LOCALTIMESTAMP) RETURNING PrinterSettingID INTO v_ID;
+  END IF;
+  RETURN v_ID;
+END $$;
+
+-- Statements, frmTransactionAccount: "EXEC [GetAllPrinterSettings]" -> every printer's offsets.
+CREATE OR REPLACE FUNCTION GetAllPrinterSettings()
+RETURNS SETOF PrinterSettings LANGUAGE sql AS $$
+  SELECT * FROM PrinterSettings ORDER BY DocType, Name;
+$$;
+
+-- FrmStatementLayout, Statements, frmRunStatements: "EXEC GetStatementAdjustments" -> the address block offsets.
+CREATE OR REPLACE FUNCTION GetStatementAdjustments()
+RETURNS SETOF StatementAdjustments LANGUAGE sql AS $$
+  SELECT * FROM StatementAdjustments ORDER BY ID;
+$$;
+
+-- FrmStatementLayout (Save): the six offsets -> the one row of statement adjustments.
+CREATE OR REPLACE FUNCTION SaveStatementAdjustments(p_RecUpDown integer, p_RecLeftRight integer, p_RecFont numeric, p_RetUpDown integer,
+                                                    p_RetLeftRight integer, p_RetFont numeric)
+RETURNS integer LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE StatementAdjustments SET RecUpDown = p_RecUpDown, RecLeftRight = p_RecLeftRight, RecFont = p_RecFont,
+         RetUpDown = p_RetUpDown, RetLeftRight = p_RetLeftRight, RetFont = p_RetFont;
+  IF NOT FOUND THEN
+    INSERT INTO StatementAdjustments (RecUpDown, RecLeftRight, RecFont, RetUpDown, RetLeftRight, RetFont)
+    VALUES (p_RecUpDown, p_RecLeftRight, p_RecFont, p_RetUpDown, p_RetLeftRight, p_RetFont);
+  END IF;
+  RETURN 1;
+END $$;
+
+-- frmCouponLayout, frmStatementLayouts, Statements, frmRunStatements...: "EXEC LoadCouponSettings" -> the coupon layouts.
+CREATE OR REPLACE FUNCTION LoadCouponSettings()
+RETURNS SETOF CouponSettings LANGUAGE sql AS $$
+  SELECT * FROM CouponSettings WHERE NOT COALESCE(IsDeleted, false) ORDER BY Name, CouponSettingID;
+$$;
+
+-- frmCouponLayout, frmStatementLayouts (Delete): (@CouponSettingID) -> how many banks use the layout.
+CREATE OR REPLACE FUNCTION CheckCouponSettingUsage(p_CouponSettingID integer)
+RETURNS integer LANGUAGE sql AS $$
+  SELECT count(*)::integer FROM Banks WHERE CouponSettingID = p_CouponSettingID AND NOT COALESCE(IsDeleted, false);
+$$;
+
+-- ClientCouponSetting.Save: (@ID or 0, ClientID, type, coupon code, vendor code, mail code, BAC code, BAC suffix,
+-- BAC include account, message 1, message 2, IsDeleted, UserID; @NewID read back) -> the client's coupon setting.
+CREATE OR REPLACE FUNCTION SaveClientCouponSetting(p_ID integer, p_ClientID integer, p_ClientCouponType integer, p_ClientCouponCode varchar,
+                                                   p_ClientVendorCode varchar, p_ClientCouponMailCode integer, p_BACClientCode varchar,
+                                                   p_BACClientSuffix varchar, p_BACIncludeTransAccount boolean, p_Message1 varchar,
+                                                   p_Message2 varchar, p_IsDeleted boolean, p_UserID integer)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE v_ID integer := COALESCE(p_ID, 0);
+BEGIN
+  IF v_ID > 0 THEN
+    UPDATE ClientCouponSettings SET ClientID = p_ClientID, ClientCouponTypeID = p_ClientCouponType, ClientCouponCode = p_ClientCouponCode,
+           ClientVendorCode = p_ClientVendorCode, ClientCouponMailCode = p_ClientCouponMailCode, BACClientCode = p_BACClientCode,
+           BACClientSuffix = p_BACClientSuffix, BACIncludeTransAccount = p_BACIncludeTransAccount, Message1 = p_Message1,
+           Message2 = p_Message2, IsDeleted = p_IsDeleted, ModifiedBy = p_UserID, LastModified = LOCALTIMESTAMP
+    WHERE ID = v_ID;
+  ELSE
+    INSERT INTO ClientCouponSettings (ClientID, ClientCouponTypeID, ClientCouponCode, ClientVendorCode, ClientCouponMailCode, BACClientCode,
+                                      BACClientSuffix, BACIncludeTransAccount, Message1, Message2, IsDeleted, ModifiedBy, LastModified)
+    VALUES (p_ClientID, p_ClientCouponType, p_ClientCouponCode, p_ClientVendorCode, p_ClientCouponMailCode, p_BACClientCode,
+            p_BACClientSuffix, p_BACIncludeTransAccount, p_Message1, p_Message2, p_IsDeleted, p_UserID, LOCALTIMESTAMP)
+    RETURNING ID INTO v_ID;
+  END IF;
+  RETURN QUERY SELECT v_ID;
+END $$;
+
+-- frmRunStatements: "EXEC [LoadClientCouponSettingsByBank] clientID, bankID" -> the client's coupon settings (the
+-- settings carry no bank of their own).
+CREATE OR REPLACE FUNCTION LoadClientCouponSettingsByBank(p_ClientID integer, p_BankID integer)
+RETURNS SETOF ClientCouponSettings LANGUAGE sql AS $$
+  SELECT * FROM ClientCouponSettings WHERE ClientID = p_ClientID AND NOT COALESCE(IsDeleted, false) ORDER BY ID;
+$$;
+
+-- frmRunStatements: (@ClientID, @BankID) scalar -> whether the client's statement definition for the bank includes
+-- coupons (no row: the caller takes True).
+CREATE OR REPLACE FUNCTION GetClientBankCouponSetting(p_ClientID integer, p_BankID integer)
+RETURNS boolean LANGUAGE sql AS $$
+  SELECT IncludeCoupons FROM StatementDefinitions
+  WHERE ClientID = p_ClientID AND BankID = p_BankID AND NOT COALESCE(IsDeleted, false) ORDER BY StatementDefID DESC LIMIT 1;
+$$;
+
+-- frmBillingRecords: "EXEC LoadBillingRecords clientID" -> the client's billing records, with the unit billing
+-- parameter named by CalcType (Parameter), its cost center's name and how many homes it bills (ItemCount).
+CREATE OR REPLACE FUNCTION LoadBillingRecords(p_ClientID integer)
+RETURNS TABLE (BillingRecordID integer, ClientID integer, Name varchar, PostingCodeID integer, Description varchar, Amount numeric(19,4),
+               CalcType integer, PostingDay integer, Frequency integer, StartDate timestamp, EndDate timestamp, ACH boolean,
+               CostCenterID integer, BilledItemType integer, RecordNumber integer, AppendFrequency boolean, AssetTypeID integer,
+               TAcctID integer, ItemCount integer, Parameter varchar, CostCenterName varchar)
+LANGUAGE sql AS $$
+  SELECT b.BillingRecordID, b.ClientID, b.Name, b.PostingCodeID, b.Description, b.Amount, COALESCE(b.CalcType, 0), COALESCE(b.PostingDay, 1),
+         COALESCE(b.Frequency, 0), b.StartDate, b.EndDate, COALESCE(b.ACH, false), COALESCE(b.CostCenterID, 0), COALESCE(b.BilledItemType, 0),
+         COALESCE(b.RecordNumber, 0), COALESCE(b.AppendFrequency, false), COALESCE(b.AssetTypeID, 0), COALESCE(b.TAcctID, 0),
+         (CASE WHEN COALESCE(b.UnitAccountID, 0) > 0 THEN 1 ELSE 0 END)::integer, p.Parameter, cc.CostCenterName::varchar
+  FROM BillingRecords b LEFT JOIN UnitBillingParameters p ON p.ParameterID = b.CalcType AND b.CalcType > 0 AND NOT p.IsDeleted
+  LEFT JOIN CostCenters cc ON cc.CostCenterID = b.CostCenterID
+  WHERE b.ClientID = p_ClientID AND NOT COALESCE(b.IsDeleted, false)
+  ORDER BY b.Name, b.BillingRecordID;
+$$;
+
+-- frmBillingEntry, frmBillingPreviewDX: "EXEC SaveBillingRun brID, clientID, batchID, today, postingDate, userID" -> the run.
+CREATE OR REPLACE FUNCTION SaveBillingRun(p_BillingRecordID integer, p_ClientID integer, p_BatchID integer, p_RunDate timestamp,
+                                          p_PostingDate timestamp, p_UserID integer)
+RETURNS integer LANGUAGE sql AS $$
+  INSERT INTO BillingRuns (BillingRecordID, ClientID, BatchID, RunDate, PostingDate, CreatedBy)
+  VALUES (p_BillingRecordID, p_ClientID, p_BatchID, p_RunDate, p_PostingDate, p_UserID) RETURNING BillingRunID;
+$$;
+
+-- frmBillingRecord: "EXEC GetBillingRunCount brID, postingDate" (scalar) -> how often the record was posted for that date.
+CREATE OR REPLACE FUNCTION GetBillingRunCount(p_BillingRecordID integer, p_PostingDate timestamp)
+RETURNS integer LANGUAGE sql AS $$
+  SELECT count(*)::integer FROM BillingRuns WHERE BillingRecordID = p_BillingRecordID AND PostingDate::date = p_PostingDate::date;
+$$;
+
+-- frmBillingEntry, frmBilling, frmSelectARParameters: "EXEC LoadGroupsShortByClientID clientID" -> the client's groups (names and codes).
+CREATE OR REPLACE FUNCTION LoadGroupsShortByClientID(p_ClientID integer)
+RETURNS TABLE (GroupID integer, ClientID integer, GroupName varchar, GroupCode varchar, ParentID integer, ParentType integer, Inactive boolean)
+LANGUAGE sql AS $$
+  SELECT g.GroupID, g.ClientID, g.GroupName::varchar, g.GroupCode::varchar, COALESCE(g.ParentID, 0), COALESCE(g.ParentType, 0), COALESCE(g.Inactive, false)
+  FROM Groups g WHERE g.ClientID = p_ClientID AND NOT COALESCE(g.IsDeleted, false) ORDER BY g.GroupName;
+$$;
+
+-- frmRunStatements: "EXEC [LoadGroupsShort]" -> every group (names and codes) with its client.
+CREATE OR REPLACE FUNCTION LoadGroupsShort()
+RETURNS TABLE (GroupID integer, ClientID integer, GroupName varchar, GroupCode varchar, ParentID integer, ParentType integer, Inactive boolean)
+LANGUAGE sql AS $$
+  SELECT g.GroupID, g.ClientID, g.GroupName::varchar, g.GroupCode::varchar, COALESCE(g.ParentID, 0), COALESCE(g.ParentType, 0), COALESCE(g.Inactive, false)
+  FROM Groups g WHERE NOT COALESCE(g.IsDeleted, false) ORDER BY g.ClientID, g.GroupName;
+$$;
+
+-- frmBilling (@ClientID): the client's cost centers; CostCenter is the name the grid's lookup shows.
+CREATE OR REPLACE FUNCTION BillingLoadCostCenters(p_ClientID integer)
+RETURNS TABLE (CostCenterID integer, ClientID integer, CostCenterNumber varchar, CostCenterName varchar, CostCenter varchar)
+LANGUAGE sql AS $$
+  SELECT c.CostCenterID, c.ClientID, c.CostCenterNumber::text::varchar, c.CostCenterName::varchar,
+         (CASE WHEN COALESCE(c.CostCenterNumber::text, '') = '' THEN c.CostCenterName ELSE c.CostCenterNumber::text || ' - ' || c.CostCenterName END)::varchar
+  FROM CostCenters c WHERE c.ClientID = p_ClientID AND NOT COALESCE(c.IsDeleted, false) ORDER BY c.CostCenterNumber, c.CostCenterName;
+$$;
+
+-- frmBillingEntry: "EXEC LoadBRCostCenters clientID" -> the client's cost centers.
+CREATE OR REPLACE FUNCTION LoadBRCostCenters(p_ClientID integer)
+RETURNS TABLE (CostCenterID integer, ClientID integer, CostCenterNumber varchar, CostCenterName varchar, CostCenter varchar)
+LANGUAGE sql AS $$
+  SELECT * FROM BillingLoadCostCenters(p_ClientID);
+$$;
+
+-- frmBillingPreviewDX: "EXEC [LoadAllCostCenters]" -> every client's cost centers.
+CREATE OR REPLACE FUNCTION LoadAllCostCenters()
+RETURNS TABLE (CostCenterID integer, ClientID integer, CostCenterNumber varchar, CostCenterName varchar, CostCenter varchar)
+LANGUAGE sql AS $$
+  SELECT c.CostCenterID, c.ClientID, c.CostCenterNumber::text::varchar, c.CostCenterName::varchar,
+         (CASE WHEN COALESCE(c.CostCenterNumber::text, '') = '' THEN c.CostCenterName ELSE c.CostCenterNumber::text || ' - ' || c.CostCenterName END)::varchar
+  FROM CostCenters c WHERE NOT COALESCE(c.IsDeleted, false) ORDER BY c.ClientID, c.CostCenterNumber;
+$$;
+
+-- frmBilling (@ClientID): the client's linked transaction accounts, IsDefault as 1/0 (the caller selects "IsDefault = 1").
+CREATE OR REPLACE FUNCTION BillingLoadClientTransactionAccounts(p_ClientID integer)
+RETURNS TABLE (ClientID integer, TAcctID integer, TAcctName varchar, IsDefault integer, LinkIsDeleted boolean)
+LANGUAGE sql AS $$
+  SELECT p_ClientID, l.TAcctID, l.TAcctName, (CASE WHEN l.IsDefault THEN 1 ELSE 0 END), l.LinkIsDeleted
+  FROM LoadClientTransactionAccountsLinking(p_ClientID) l
+  WHERE (l.LinkID > 0 AND NOT l.LinkIsDeleted) OR (l.LinkID = 0 AND l.DefaultLinkToClient);
+$$;
+
+-- frmBillingPreviewDX: "EXEC LoadAllTransactionAccounts" -> every transaction account.
+CREATE OR REPLACE FUNCTION LoadAllTransactionAccounts()
+RETURNS SETOF TransactionAccounts LANGUAGE sql AS $$
+  SELECT * FROM TransactionAccounts WHERE NOT COALESCE(IsDeleted, false) ORDER BY TAcctName;
+$$;
+
+-- frmBillingPreviewDX: "EXEC LoadAllPostingCodesShort" -> every client's posting codes.
+CREATE OR REPLACE FUNCTION LoadAllPostingCodesShort()
+RETURNS SETOF PostingCodes LANGUAGE sql AS $$
+  SELECT * FROM PostingCodes WHERE NOT COALESCE(IsDeleted, false) ORDER BY ClientID, PostingCode;
+$$;
+
+-- BillingRecordImportOptions.LoadOptions: "EXEC LoadBillingRecordImportOptions importDefID" -> the definition's options.
+CREATE OR REPLACE FUNCTION LoadBillingRecordImportOptions(p_ImportDefID integer)
+RETURNS TABLE (BRImportID integer, BRClientID integer, BRPostingCodeID integer, BRDesc varchar, BRTransAcctID integer,
+               BRCostCenterID integer, BRAch boolean, BRPaymentType integer)
+LANGUAGE sql AS $$
+  SELECT o.BRImportID, o.ClientID, o.PostingCodeID, o.Description, o.TransAcctID, o.CostCenterID, COALESCE(o.ACH, false), o.PaymentType
+  FROM BillingRecordImportOptions o WHERE o.ImportDefID = p_ImportDefID ORDER BY o.BRImportID;
+$$;
+
+-- frmBillingRecordImportOptions (Save): (ImportDefID, ClientID, PostingCodeID, Description, TransAcctID, ACH, PaymentType,
+-- UserID, BRImportID or 0, CostCenterID) -> the definition's options, one row per definition.
+CREATE OR REPLACE FUNCTION SaveBillingRecordOptions(p_ImportDefID integer, p_ClientID integer, p_PostingCodeID integer, p_Description varchar,
+                                                    p_TransAcctID integer, p_ACH boolean, p_PaymentType integer, p_UserID integer,
+                                                    p_BRImportID integer, p_CostCenterID integer)
+RETURNS integer LANGUAGE plpgsql AS $$
+DECLARE v_ID integer;
+BEGIN
+  UPDATE BillingRecordImportOptions SET ImportDefID = p_ImportDefID, ClientID = p_ClientID, PostingCodeID = p_PostingCodeID,
+         Description = p_Description, TransAcctID = p_TransAcctID, ACH = p_ACH, PaymentType = p_PaymentType,
+         CostCenterID = p_CostCenterID, ModifiedBy = p_UserID, LastModified = LOCALTIMESTAMP
+  WHERE BRImportID = p_BRImportID OR (COALESCE(p_BRImportID, 0) <= 0 AND ImportDefID = p_ImportDefID)
+  RETURNING BRImportID INTO v_ID;
+  IF v_ID IS NULL THEN
+    INSERT INTO BillingRecordImportOptions (ImportDefID, ClientID, PostingCodeID, Description, TransAcctID, ACH, PaymentType, CostCenterID,
+                                            ModifiedBy, LastModified)
+    VALUES (p_ImportDefID, p_ClientID, p_PostingCodeID, p_Description, p_TransAcctID, p_ACH, p_PaymentType, p_CostCenterID, p_UserID, LOCALTIMESTAMP)
+    RETURNING BRImportID INTO v_ID;
+  END IF;
+  RETURN v_ID;
+END $$;

@@ -520,12 +520,6 @@ LANGUAGE sql AS $$
   SELECT $2, s.UserID, $4 FROM AlertSubscriptions s WHERE s.AlertTypeID = $1 AND s.Enabled
 $$;
 
--- frmSelectARParameters: "EXEC [LoadGroupsShortByClientID] <ClientID>" -> the association's groups (GroupID, GroupName, ClientID).
-CREATE OR REPLACE FUNCTION LoadGroupsShortByClientID(p_ClientID integer) RETURNS TABLE (GroupID integer, GroupName varchar, ClientID integer)
-LANGUAGE sql STABLE AS $$
-  SELECT g.GroupID, g.GroupName::varchar, g.ClientID FROM Groups g WHERE g.ClientID = $1 AND NOT coalesce(g.IsDeleted, false) ORDER BY g.GroupName, g.GroupID
-$$;
-
 -- frmSelectARParameters: "EXEC [LoadAllUnitAccountsShortFromGroupID] <GroupID>" -> the group's accounts (UnitAccountID, AccountNumber).
 CREATE OR REPLACE FUNCTION LoadAllUnitAccountsShortFromGroupID(p_GroupID integer) RETURNS TABLE (UnitAccountID integer, AccountNumber varchar)
 LANGUAGE sql STABLE AS $$
@@ -961,3 +955,10 @@ BEGIN
     RETURNING StatusID INTO NewID;
   END IF;
 END $$;
+
+-- Maintenance: whether each work order has been invoiced by its maintenance company (the program joins
+-- SELECT ... FROM MaintenanceProblems p JOIN udfGetMaintCompanyInvoicedValue() mdi ON p.ProblemID = mdi.ProblemID).
+CREATE OR REPLACE FUNCTION udfGetMaintCompanyInvoicedValue() RETURNS TABLE (ProblemID integer, Invoiced boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT p.ProblemID, EXISTS (SELECT 1 FROM MaintenanceCompanyInvoices i WHERE i.ProblemID = p.ProblemID) FROM MaintenanceProblems p
+$$;
