@@ -962,3 +962,37 @@ CREATE OR REPLACE FUNCTION udfGetMaintCompanyInvoicedValue() RETURNS TABLE (Prob
 LANGUAGE sql STABLE AS $$
   SELECT p.ProblemID, EXISTS (SELECT 1 FROM MaintenanceCompanyInvoices i WHERE i.ProblemID = p.ProblemID) FROM MaintenanceProblems p
 $$;
+
+-- TimeType.Save: "[SaveTimeType]" (@NewID out) adds or changes a kind of time.
+CREATE OR REPLACE FUNCTION SaveTimeType(p_TimeTypeID integer, p_Name varchar, p_Rate numeric, p_Billable boolean, p_Description varchar,
+  p_IsDeleted boolean, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_TimeTypeID, 0) > 0 THEN
+    UPDATE TimeTypes SET Name = p_Name, Rate = p_Rate, Billable = coalesce(p_Billable, false), Description = p_Description,
+      IsDeleted = coalesce(p_IsDeleted, false) WHERE TimeTypeID = p_TimeTypeID;
+    NewID := p_TimeTypeID;
+  ELSE
+    INSERT INTO TimeTypes (Name, Rate, Billable, Description, IsDeleted)
+    VALUES (p_Name, p_Rate, coalesce(p_Billable, false), p_Description, coalesce(p_IsDeleted, false)) RETURNING TimeTypeID INTO NewID;
+  END IF;
+END $$;
+
+-- Signature.Save: "SaveEmployeeEmailSignature" (@NewID out) adds or changes an employee's e-mail signature.
+CREATE OR REPLACE FUNCTION SaveEmployeeEmailSignature(p_SignatureID integer, p_EmployeeID integer, p_Name varchar, p_RTF text,
+  p_IsDefault boolean, p_AutoAdd boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_SignatureID, 0) > 0 THEN
+    UPDATE EmployeeEmailSignatures SET EmployeeID = p_EmployeeID, Name = p_Name, RTF = p_RTF, IsDefault = coalesce(p_IsDefault, false),
+      AutoAdd = coalesce(p_AutoAdd, false) WHERE SignatureID = p_SignatureID;
+    NewID := p_SignatureID;
+  ELSE
+    INSERT INTO EmployeeEmailSignatures (EmployeeID, Name, RTF, IsDefault, AutoAdd, CreatedBy)
+    VALUES (p_EmployeeID, p_Name, p_RTF, coalesce(p_IsDefault, false), coalesce(p_AutoAdd, false), p_UserID) RETURNING SignatureID INTO NewID;
+  END IF;
+END $$;
+
+-- Email (the provider's API key): "GetEmailProviderCredentials" -> the stored, encrypted key ("key").
+CREATE OR REPLACE FUNCTION GetEmailProviderCredentials() RETURNS TABLE ("key" text)
+LANGUAGE sql STABLE AS $$ SELECT c."key" FROM EmailProviderCredentials c ORDER BY c.CredentialID DESC LIMIT 1 $$;

@@ -176,3 +176,25 @@ ALTER TABLE EmailSettings ADD COLUMN IF NOT EXISTS Subject text;
 ALTER TABLE EmailSettings ADD COLUMN IF NOT EXISTS Body text;
 ALTER TABLE EmailSettings ADD COLUMN IF NOT EXISTS ReturnReceipt boolean NOT NULL DEFAULT false;
 ALTER TABLE EmailSettings ADD COLUMN IF NOT EXISTS EmployeeID integer;
+
+-- Kinds of time of the time tracking (SaveTimeType; listed by LoadTimeTypes).
+CREATE TABLE IF NOT EXISTS TimeTypes (TimeTypeID serial PRIMARY KEY);
+ALTER TABLE TimeTypes ADD COLUMN IF NOT EXISTS Name varchar;
+ALTER TABLE TimeTypes ADD COLUMN IF NOT EXISTS Rate numeric(19,4);
+ALTER TABLE TimeTypes ADD COLUMN IF NOT EXISTS Billable boolean NOT NULL DEFAULT false;
+ALTER TABLE TimeTypes ADD COLUMN IF NOT EXISTS Description varchar;
+ALTER TABLE TimeTypes ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+-- An employee's e-mail signatures (SaveEmployeeEmailSignature; deleted through DeleteObject 94).
+CREATE TABLE IF NOT EXISTS EmployeeEmailSignatures (SignatureID serial PRIMARY KEY);
+ALTER TABLE EmployeeEmailSignatures ADD COLUMN IF NOT EXISTS EmployeeID integer;
+ALTER TABLE EmployeeEmailSignatures ADD COLUMN IF NOT EXISTS Name varchar;
+ALTER TABLE EmployeeEmailSignatures ADD COLUMN IF NOT EXISTS RTF text;
+ALTER TABLE EmployeeEmailSignatures ADD COLUMN IF NOT EXISTS IsDefault boolean NOT NULL DEFAULT false;
+ALTER TABLE EmployeeEmailSignatures ADD COLUMN IF NOT EXISTS AutoAdd boolean NOT NULL DEFAULT false;
+ALTER TABLE EmployeeEmailSignatures ADD COLUMN IF NOT EXISTS CreatedBy integer;
+ALTER TABLE EmployeeEmailSignatures ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+-- The e-mail provider's key, kept encrypted (GetEmailProviderCredentials reads "key").
+CREATE TABLE IF NOT EXISTS EmailProviderCredentials (CredentialID serial PRIMARY KEY);
+ALTER TABLE EmailProviderCredentials ADD COLUMN IF NOT EXISTS "key" text;
