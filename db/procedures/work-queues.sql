@@ -939,7 +939,7 @@ LANGUAGE sql AS $$ DELETE FROM CCRAssignments WHERE ClientID = $1 AND KBItemID =
 
 -- frmRecurringWorkOrders / frmProblem: "EXEC LoadRecurringWOCategories" -> the recurring work order categories (CategoryID, Category).
 CREATE OR REPLACE FUNCTION LoadRecurringWOCategories() RETURNS SETOF RecurringWOCategories
-LANGUAGE sql STABLE AS $$ SELECT * FROM RecurringWOCategories c WHERE NOT c.IsDeleted ORDER BY c.Category, c.CategoryID $$;
+LANGUAGE sql STABLE AS $$ SELECT * FROM RecurringWOCategories c ORDER BY c.Category, c.CategoryID $$;
 
 -- ProblemStatus.Save (maintenance statuses): "[SaveProblemStatus]" (@NewID out) adds or changes a work order status
 -- (a deleted one is flagged).
@@ -996,3 +996,24 @@ END $$;
 -- Email (the provider's API key): "GetEmailProviderCredentials" -> the stored, encrypted key ("key").
 CREATE OR REPLACE FUNCTION GetEmailProviderCredentials() RETURNS TABLE ("key" text)
 LANGUAGE sql STABLE AS $$ SELECT c."key" FROM EmailProviderCredentials c ORDER BY c.CredentialID DESC LIMIT 1 $$;
+
+-- frmDocumentManagementSettings: "EXEC DM_SaveCaliberBLOBsAsFiles" (switching from storage in the database to the file
+-- system) writes each stored document to a file <DocumentID>.<Extension> under the storage folder (the setting
+-- Document_Storage_ExtraInfo), points DocPath at it and clears the stored copy.
+CREATE OR REPLACE FUNCTION DM_SaveCaliberBLOBsAsFiles() RETURNS void
+LANGUAGE plpgsql AS $$
+DECLARE v_root text := (SELECT s.SettingValue FROM Settings s WHERE s.SettingName = 'Document_Storage_ExtraInfo' ORDER BY s.SettingID LIMIT 1);
+        d record;
+        v_oid oid;
+        v_name text;
+BEGIN
+  IF coalesce(v_root, '') = '' THEN RETURN; END IF;
+  IF right(v_root, 1) NOT IN ('/', '\') THEN v_root := v_root || '/'; END IF;
+  FOR d IN SELECT x.DocumentID, x.Extension, x.DocBLOB FROM Documents x WHERE x.DocBLOB IS NOT NULL AND NOT x.IsDeleted LOOP
+    v_name := d.DocumentID::text || CASE WHEN coalesce(d.Extension, '') = '' THEN '' ELSE '.' || ltrim(d.Extension, '.') END;
+    v_oid := lo_from_bytea(0, d.DocBLOB);
+    PERFORM lo_export(v_oid, v_root || v_name);
+    PERFORM lo_unlink(v_oid);
+    UPDATE Documents SET DocPath = v_name, DocBLOB = NULL WHERE DocumentID = d.DocumentID;
+  END LOOP;
+END $$;

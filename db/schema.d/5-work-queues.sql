@@ -141,10 +141,3 @@ CREATE TABLE IF NOT EXISTS ARC_ChecklistItems (
   ModifiedBy integer,
   IsDeleted boolean NOT NULL DEFAULT false
 );
-
--- Categories of recurring work orders (frmProblem adds them; frmRecurringWorkOrders filters by them).
-CREATE TABLE IF NOT EXISTS RecurringWOCategories (
-  CategoryID serial PRIMARY KEY,
-  Category varchar(100),
-  IsDeleted boolean NOT NULL DEFAULT false
-);
