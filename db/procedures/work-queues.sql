@@ -1017,3 +1017,30 @@ BEGIN
     UPDATE Documents SET DocPath = v_name, DocBLOB = NULL WHERE DocumentID = d.DocumentID;
   END LOOP;
 END $$;
+
+-- frmTemplatesCE / frmDXMaintenanceViewer: "[SaveDefaultTemplate] @ClientID, @TemplateID, @IsDeleted, @UserID" marks the
+-- template default for the association (0: all), or unmarks it.
+CREATE OR REPLACE FUNCTION SaveDefaultTemplate(p_ClientID integer, p_TemplateID integer, p_IsDeleted boolean, p_UserID integer) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE DefaultTemplates SET IsDeleted = coalesce(p_IsDeleted, false), ModifiedBy = p_UserID
+  WHERE ClientID = coalesce(p_ClientID, 0) AND TemplateID = p_TemplateID;
+  IF NOT FOUND THEN
+    INSERT INTO DefaultTemplates (ClientID, TemplateID, IsDeleted, ModifiedBy) VALUES (coalesce(p_ClientID, 0), p_TemplateID, coalesce(p_IsDeleted, false), p_UserID);
+  END IF;
+END $$;
+
+-- frmTemplatesCE: "[GetTemplateDefaultStatus] @ClientID, @TemplateID" -> whether the template is a default (scalar).
+CREATE OR REPLACE FUNCTION GetTemplateDefaultStatus(p_ClientID integer, p_TemplateID integer) RETURNS TABLE (IsDefault boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT EXISTS (SELECT 1 FROM DefaultTemplates d WHERE d.ClientID = coalesce($1, 0) AND d.TemplateID = $2 AND NOT d.IsDeleted)
+$$;
+
+-- frmDXMaintenanceViewer: "EXEC [GetDefaultWorkOrderTemplate] <ClientID>" -> the default work order template (usage 1),
+-- the association's own before the one for all (TemplateID, TemplateName).
+CREATE OR REPLACE FUNCTION GetDefaultWorkOrderTemplate(p_ClientID integer) RETURNS TABLE (TemplateID integer, TemplateName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT t.TemplateID, t.Name::varchar FROM DefaultTemplates d JOIN Templates t ON t.TemplateID = d.TemplateID AND NOT t.IsDeleted
+  WHERE d.ClientID IN (0, $1) AND NOT d.IsDeleted AND t.UsageType = 1
+  ORDER BY (d.ClientID = $1) DESC, d.DefaultTemplateID DESC
+$$;

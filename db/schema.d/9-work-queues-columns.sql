@@ -198,3 +198,11 @@ ALTER TABLE EmployeeEmailSignatures ADD COLUMN IF NOT EXISTS IsDeleted boolean N
 -- The e-mail provider's key, kept encrypted (GetEmailProviderCredentials reads "key").
 CREATE TABLE IF NOT EXISTS EmailProviderCredentials (CredentialID serial PRIMARY KEY);
 ALTER TABLE EmailProviderCredentials ADD COLUMN IF NOT EXISTS "key" text;
+
+-- The templates marked default, for every association (ClientID 0) or one (SaveDefaultTemplate, GetTemplateDefaultStatus,
+-- GetDefaultWorkOrderTemplate).
+CREATE TABLE IF NOT EXISTS DefaultTemplates (DefaultTemplateID serial PRIMARY KEY);
+ALTER TABLE DefaultTemplates ADD COLUMN IF NOT EXISTS ClientID integer NOT NULL DEFAULT 0;
+ALTER TABLE DefaultTemplates ADD COLUMN IF NOT EXISTS TemplateID integer;
+ALTER TABLE DefaultTemplates ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+ALTER TABLE DefaultTemplates ADD COLUMN IF NOT EXISTS ModifiedBy integer;
