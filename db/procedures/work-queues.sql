@@ -1044,3 +1044,11 @@ LANGUAGE sql STABLE AS $$
   WHERE d.ClientID IN (0, $1) AND NOT d.IsDeleted AND t.UsageType = 1
   ORDER BY (d.ClientID = $1) DESC, d.DefaultTemplateID DESC
 $$;
+
+-- frmKBSettings: "EXEC GetCountKBCategories '<name filter>', <KBCatType>" -> how many knowledge-base categories of the type
+-- (0 violation, 1 maintenance) there are, those whose name starts with the filter (all for '') (scalar).
+CREATE OR REPLACE FUNCTION GetCountKBCategories(p_Filter varchar, p_KBCatType integer) RETURNS TABLE (CategoryCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT count(*)::integer FROM KBCategories c
+  WHERE c.KBCatType = $2 AND NOT coalesce(c.IsDeleted, false) AND c.CategoryName ILIKE coalesce($1, '') || '%'
+$$;
