@@ -636,3 +636,33 @@ BEGIN
   END IF;
   RETURN v_ID;
 END $$;
+
+-- FrmPendingCouponQueue: "EXEC [GetPendingCouponQueueObjects]" -> the queued coupon books with their association,
+-- account number and owners' names.
+CREATE OR REPLACE FUNCTION GetPendingCouponQueueObjects()
+RETURNS TABLE (ID integer, ClientID integer, UnitAccountID integer, Client varchar, AccountNumber varchar, OwnerName varchar,
+               StartDate timestamp, EndDate timestamp, Amount numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT q.ID, q.ClientID, q.UnitAccountID, c.ClientName::varchar, ua.AccountNumber::varchar, ua.OfficialDeedNames::varchar,
+         q.StartDate, q.EndDate, COALESCE(q.Amount, 0)
+  FROM CouponQueue q LEFT JOIN Clients c ON c.ClientID = q.ClientID LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = q.UnitAccountID
+  WHERE NOT COALESCE(q.IsDeleted, false)
+  ORDER BY c.ClientName, ua.AccountNumber, q.ID;
+$$;
+
+-- FrmPendingCouponQueue (Delete): (@ItemID, @UserID) -> the item leaves the queue.
+CREATE OR REPLACE FUNCTION RemoveQueuedCoupon(p_ItemID integer, p_UserID integer)
+RETURNS integer LANGUAGE sql AS $$
+  UPDATE CouponQueue SET IsDeleted = true, ModifiedBy = p_UserID, LastModified = LOCALTIMESTAMP WHERE ID = p_ItemID;
+  SELECT p_ItemID;
+$$;
+
+-- frmAREntry, frmAREntryCOE: "EXEC [GetUnitAccountACHDefinitions] unitAccountID" -> the account's active ACH definitions.
+CREATE OR REPLACE FUNCTION GetUnitAccountACHDefinitions(p_UnitAccountID integer)
+RETURNS TABLE (ACHDefinitionID integer, UnitAccountID integer, Name varchar, NameOnAccount varchar, BankName varchar)
+LANGUAGE sql AS $$
+  SELECT a.ACHDefinitionID, a.UnitAccountID, a.Name::varchar, a.NameOnAccount::varchar, a.BankName::varchar
+  FROM ACHDefinitions a
+  WHERE a.UnitAccountID = p_UnitAccountID AND NOT COALESCE(a.IsDeleted, false) AND COALESCE(a.IsActive, true)
+  ORDER BY a.Name, a.ACHDefinitionID;
+$$;

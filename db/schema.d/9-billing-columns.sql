@@ -99,3 +99,14 @@ ALTER TABLE BillingRecordImportOptions ADD COLUMN IF NOT EXISTS ACH boolean DEFA
 ALTER TABLE BillingRecordImportOptions ADD COLUMN IF NOT EXISTS PaymentType integer;
 ALTER TABLE BillingRecordImportOptions ADD COLUMN IF NOT EXISTS ModifiedBy integer;
 ALTER TABLE BillingRecordImportOptions ADD COLUMN IF NOT EXISTS LastModified timestamp;
+
+-- A queued coupon book (FrmPendingCouponQueue): the period and amount it covers.
+CREATE TABLE IF NOT EXISTS CouponQueue (ID serial PRIMARY KEY);
+ALTER TABLE CouponQueue ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE CouponQueue ADD COLUMN IF NOT EXISTS UnitAccountID integer;
+ALTER TABLE CouponQueue ADD COLUMN IF NOT EXISTS StartDate timestamp;
+ALTER TABLE CouponQueue ADD COLUMN IF NOT EXISTS EndDate timestamp;
+ALTER TABLE CouponQueue ADD COLUMN IF NOT EXISTS Amount numeric(19,4) DEFAULT 0;
+ALTER TABLE CouponQueue ADD COLUMN IF NOT EXISTS ModifiedBy integer;
+ALTER TABLE CouponQueue ADD COLUMN IF NOT EXISTS LastModified timestamp;
+ALTER TABLE CouponQueue ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT false;

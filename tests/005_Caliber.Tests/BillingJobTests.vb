@@ -131,4 +131,20 @@ Public Class BillingJobTests
                     End Using
                 End Sub)
     End Sub
+    ' Coupons (FrmPendingCouponQueue): the queued coupon books are listed with their association,
+    ' account and amount.
+    <Fact>
+    Public Sub PendingCouponQueue_ListsTheQueuedBooks()
+        Exec("DELETE FROM CouponQueue;" &
+             "INSERT INTO CouponQueue (ClientID, UnitAccountID, StartDate, EndDate, Amount) VALUES " &
+             "(1, 1, '2026-01-01', '2026-12-31', 1800), (1, 2, '2026-01-01', '2026-12-31', 1200)")
+        Sta.Run(Sub()
+                    Using f As New Caliber.FrmPendingCouponQueue()
+                        Dim rows = CType(Member(f, "dgCoupons"), DataGridView).Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).ToList()
+                        Assert.Equal(2, rows.Count)
+                        Assert.Equal("Willow Creek HOA", CStr(rows(0).Cells(0).Value))
+                        Assert.Equal(FormatCurrency(1800D), CStr(rows(0).Cells(5).Value))
+                    End Using
+                End Sub)
+    End Sub
 End Class
