@@ -666,3 +666,25 @@ LANGUAGE sql AS $$
   WHERE a.UnitAccountID = p_UnitAccountID AND NOT COALESCE(a.IsDeleted, false) AND COALESCE(a.IsActive, true)
   ORDER BY a.Name, a.ACHDefinitionID;
 $$;
+
+-- frmBillingEntry, frmBillingPreviewDX, FrmDelinquencyEntry: "EXEC LoadAccountsOwnersAddresses clientID" -> the client's
+-- accounts with their home's address and owners' names (RentalClient: the home is a rental).
+CREATE OR REPLACE FUNCTION LoadAccountsOwnersAddresses(p_ClientID integer)
+RETURNS TABLE (UnitAccountID integer, UnitID integer, GroupID integer, ClientID integer, AccountNumber varchar, Owner varchar, OwnerID integer,
+               Address varchar, IsCurrent boolean, AccountingHold boolean, Hold boolean, RentalClient boolean)
+LANGUAGE sql AS $$
+  SELECT ua.UnitAccountID, ua.UnitID, COALESCE(ua.GroupID, u.GroupID), ua.ClientID, ua.AccountNumber::varchar, ua.OfficialDeedNames::varchar, 0,
+         trim(concat_ws(' ', u.Address1, u.Address2))::varchar, COALESCE(ua.IsCurrent, false), COALESCE(ua.AccountingHold, false),
+         COALESCE(ua.Hold, false), COALESCE(u.IsHOARental, false)
+  FROM UnitAccounts ua LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  WHERE ua.ClientID = p_ClientID AND NOT COALESCE(ua.IsDeleted, false)
+  ORDER BY ua.AccountNumber;
+$$;
+
+-- frmBilling (@ClientID): the client's accounts with their owners and addresses (as LoadAccountsOwnersAddresses).
+CREATE OR REPLACE FUNCTION BillingAccountsOwnersAddresses(p_ClientID integer)
+RETURNS TABLE (UnitAccountID integer, UnitID integer, GroupID integer, ClientID integer, AccountNumber varchar, Owner varchar, OwnerID integer,
+               Address varchar, IsCurrent boolean, AccountingHold boolean, Hold boolean, RentalClient boolean)
+LANGUAGE sql AS $$
+  SELECT * FROM LoadAccountsOwnersAddresses(p_ClientID);
+$$;
