@@ -688,3 +688,38 @@ RETURNS TABLE (UnitAccountID integer, UnitID integer, GroupID integer, ClientID 
 LANGUAGE sql AS $$
   SELECT * FROM LoadAccountsOwnersAddresses(p_ClientID);
 $$;
+
+-- AccountingRequest.Save: (@AccountingRequestID or 0, text, type, date, client, unit, unit account, AR transaction,
+-- transaction account, status, IsDeleted, UserID; @NewID read back) -> the request.
+CREATE OR REPLACE FUNCTION SaveAccountingRequest(p_AccountingRequestID integer, p_RequestText text, p_RequestType integer, p_RequestDate timestamp,
+                                                 p_ClientID integer, p_UnitID integer, p_UnitAccountID integer, p_ARTransactionID integer,
+                                                 p_TAcctID integer, p_Status integer, p_IsDeleted boolean, p_UserID integer)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE v_ID integer := COALESCE(p_AccountingRequestID, 0);
+BEGIN
+  IF v_ID > 0 THEN
+    UPDATE AccountingRequests SET RequestText = p_RequestText, RequestType = p_RequestType, RequestDate = p_RequestDate, ClientID = p_ClientID,
+           UnitID = p_UnitID, UnitAccountID = p_UnitAccountID, ARTransactionID = p_ARTransactionID, TAcctID = p_TAcctID, Status = p_Status,
+           IsDeleted = p_IsDeleted, ModifiedBy = p_UserID, LastModified = LOCALTIMESTAMP
+    WHERE AccountingRequestID = v_ID;
+  ELSE
+    INSERT INTO AccountingRequests (RequestText, RequestType, RequestDate, ClientID, UnitID, UnitAccountID, ARTransactionID, TAcctID, Status,
+                                    IsDeleted, CreatedBy, LastModified)
+    VALUES (p_RequestText, p_RequestType, p_RequestDate, p_ClientID, p_UnitID, p_UnitAccountID, p_ARTransactionID, p_TAcctID, p_Status,
+            p_IsDeleted, p_UserID, LOCALTIMESTAMP)
+    RETURNING AccountingRequestID INTO v_ID;
+  END IF;
+  RETURN QUERY SELECT v_ID;
+END $$;
+
+-- frmTransactionAccount, frmCreateNewDepositRegister, frmOtherDeposits...: "EXEC LoadPaymentGLAccounts clientID" -> the
+-- client's accounts that payments can be deposited to (bank-linked), with the name shown for each.
+CREATE OR REPLACE FUNCTION LoadPaymentGLAccounts(p_ClientID integer)
+RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar, AccountName varchar, AccountDisplayName varchar, BankID integer)
+LANGUAGE sql AS $$
+  SELECT a.AccountID, a.ClientID, a.AccountNumber::varchar, a.AccountName::varchar,
+         trim(concat_ws(' - ', NULLIF(a.AccountNumber::text, ''), a.AccountName))::varchar, COALESCE(a.BankID, 0)
+  FROM Accounts a
+  WHERE a.ClientID = p_ClientID AND COALESCE(a.IsBankLink, false) AND NOT COALESCE(a.IsDeleted, false) AND NOT COALESCE(a.Inactive, false)
+  ORDER BY a.AccountNumber;
+$$;

@@ -110,3 +110,19 @@ ALTER TABLE CouponQueue ADD COLUMN IF NOT EXISTS Amount numeric(19,4) DEFAULT 0;
 ALTER TABLE CouponQueue ADD COLUMN IF NOT EXISTS ModifiedBy integer;
 ALTER TABLE CouponQueue ADD COLUMN IF NOT EXISTS LastModified timestamp;
 ALTER TABLE CouponQueue ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT false;
+
+-- A request made on a home's account for the accounting staff (AccountingRequest).
+CREATE TABLE IF NOT EXISTS AccountingRequests (AccountingRequestID serial PRIMARY KEY);
+ALTER TABLE AccountingRequests ADD COLUMN IF NOT EXISTS RequestText text;
+ALTER TABLE AccountingRequests ADD COLUMN IF NOT EXISTS RequestType integer;
+ALTER TABLE AccountingRequests ADD COLUMN IF NOT EXISTS RequestDate timestamp;
+ALTER TABLE AccountingRequests ADD COLUMN IF NOT EXISTS ClientID integer;
+ALTER TABLE AccountingRequests ADD COLUMN IF NOT EXISTS UnitID integer;
+ALTER TABLE AccountingRequests ADD COLUMN IF NOT EXISTS UnitAccountID integer;
+ALTER TABLE AccountingRequests ADD COLUMN IF NOT EXISTS ARTransactionID integer;
+ALTER TABLE AccountingRequests ADD COLUMN IF NOT EXISTS TAcctID integer;
+ALTER TABLE AccountingRequests ADD COLUMN IF NOT EXISTS Status integer;
+ALTER TABLE AccountingRequests ADD COLUMN IF NOT EXISTS IsDeleted boolean DEFAULT false;
+ALTER TABLE AccountingRequests ADD COLUMN IF NOT EXISTS CreatedBy integer;
+ALTER TABLE AccountingRequests ADD COLUMN IF NOT EXISTS ModifiedBy integer;
+ALTER TABLE AccountingRequests ADD COLUMN IF NOT EXISTS LastModified timestamp;
