@@ -723,3 +723,35 @@ LANGUAGE sql AS $$
   WHERE a.ClientID = p_ClientID AND COALESCE(a.IsBankLink, false) AND NOT COALESCE(a.IsDeleted, false) AND NOT COALESCE(a.Inactive, false)
   ORDER BY a.AccountNumber;
 $$;
+
+-- Statements: "EXEC [GetValidationPostingCodesWithGroupAndTAcct]" -> for each group and each transaction account its
+-- client uses, the client's lockbox (validation) posting code and its LockboxCode.
+CREATE OR REPLACE FUNCTION GetValidationPostingCodesWithGroupAndTAcct()
+RETURNS TABLE (GroupID integer, ClientID integer, TAcctID integer, PostingCodeID integer, PostingCode varchar, LockboxCode varchar)
+LANGUAGE sql AS $$
+  SELECT g.GroupID, g.ClientID, l.TAcctID, pc.PostingCodeID, pc.PostingCode, pc.LockboxCode
+  FROM Groups g
+  JOIN LinkClientToTransactionAccount l ON l.ClientID = g.ClientID AND NOT COALESCE(l.IsDeleted, false)
+  JOIN LATERAL (SELECT p.* FROM PostingCodes p WHERE p.ClientID = g.ClientID AND p.LockBoxFlag AND NOT COALESCE(p.IsDeleted, false)
+                ORDER BY p.PostingCodeID LIMIT 1) pc ON true
+  WHERE NOT COALESCE(g.IsDeleted, false)
+  ORDER BY g.GroupID, l.TAcctID;
+$$;
+
+-- frmTransactionAccount (coupons): "EXEC [GetValidationPostingCodesWithGroupAndTAcctByGroup] groupID" -> the group's rows of the above.
+CREATE OR REPLACE FUNCTION GetValidationPostingCodesWithGroupAndTAcctByGroup(p_GroupID integer)
+RETURNS TABLE (GroupID integer, ClientID integer, TAcctID integer, PostingCodeID integer, PostingCode varchar, LockboxCode varchar)
+LANGUAGE sql AS $$
+  SELECT * FROM GetValidationPostingCodesWithGroupAndTAcct() v WHERE v.GroupID = p_GroupID;
+$$;
+
+-- frmAREntry (a rental home): "EXEC LoadRentalCostCenters clientID, groupID" -> the cost centers for the entry: the
+-- group's own cost center first, then the client's others.
+CREATE OR REPLACE FUNCTION LoadRentalCostCenters(p_ClientID integer, p_GroupID integer)
+RETURNS TABLE (CostCenterID integer, ClientID integer, CostCenterNumber varchar, CostCenterName varchar)
+LANGUAGE sql AS $$
+  SELECT c.CostCenterID, c.ClientID, c.CostCenterNumber::text::varchar, c.CostCenterName::varchar
+  FROM CostCenters c
+  WHERE c.ClientID = p_ClientID AND NOT COALESCE(c.IsDeleted, false)
+  ORDER BY (c.CostCenterID = (SELECT g.CostCenterID FROM Groups g WHERE g.GroupID = p_GroupID)) DESC NULLS LAST, c.CostCenterNumber;
+$$;
