@@ -579,3 +579,506 @@ BEGIN
       AND NOT EXISTS (SELECT 1 FROM PostingCodes q WHERE q.ClientID = $2 AND q.PostingCode = p.PostingCode AND NOT q.IsDeleted);
   END IF;
 END $$;
+
+-- Corporate accounting (MCB). frmMCBBillingTypes, frmMCBBillingRecord, frmBillingItem, frmMCBPendingCharges:
+-- the master billing types not flagged deleted.
+CREATE OR REPLACE FUNCTION MCB_LoadBillingTypes()
+RETURNS TABLE (BillingTypeID integer, BillingTypeName text, BillingTypeType integer)
+LANGUAGE sql STABLE AS $$
+  SELECT t.BillingTypeID, t.BillingTypeName, t.BillingTypeType FROM MCBBillingTypes t WHERE NOT t.IsDeleted ORDER BY t.BillingTypeName
+$$;
+
+-- MCBBillingType.Save: inserts (ID 0) or updates a master billing type; IsDeleted flags it; the id comes back in NewID.
+CREATE OR REPLACE FUNCTION MCB_SaveMasterBillingType(BillingTypeID integer, BillingTypeName text, BillingTypeType integer, UserID integer,
+  IsDeleted boolean, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce($1, 0) > 0 THEN
+    UPDATE MCBBillingTypes t SET BillingTypeName = $2, BillingTypeType = $3, IsDeleted = coalesce($5, false), LastModified = LOCALTIMESTAMP, ModifiedBy = $4
+    WHERE t.BillingTypeID = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO MCBBillingTypes (BillingTypeName, BillingTypeType, IsDeleted, CreatedBy) VALUES ($2, $3, coalesce($5, false), $4)
+    RETURNING MCBBillingTypes.BillingTypeID INTO NewID;
+  END IF;
+END $$;
+
+-- frmClientMgmtBilling (ClientID) and frmMCBBilllingItemByPostingCode (ClientID, PostingCodeId: the items
+-- whose AP posting code it is; 0 or absent: all): a client's billing items with their type's name.
+CREATE OR REPLACE FUNCTION MCB_LoadClientBillingItems(ClientID integer, PostingCodeId integer DEFAULT 0)
+RETURNS TABLE (BillingItemID integer, Name text, BillingTypeID integer, BillingType text, ClientID integer, CalcType integer,
+  Description text, FixedAmount numeric(19,4), ItemCount numeric(19,4), Floor numeric(19,4), AmountPer numeric(19,4),
+  GLAccountID integer, CostCenterID integer, StartDate timestamp, EndDate timestamp, ApPostingCodeId integer)
+LANGUAGE sql STABLE AS $$
+  SELECT i.BillingItemID, i.Name, i.BillingTypeID, t.BillingTypeName, i.ClientID, i.CalcType, i.Description, i.FixedAmount, i.ItemCount,
+    i.Floor, i.AmountPer, i.GLAccountID, i.CostCenterID, i.StartDate, i.EndDate, i.ApPostingCodeId
+  FROM MCBBillingItems i LEFT JOIN MCBBillingTypes t ON t.BillingTypeID = i.BillingTypeID
+  WHERE i.ClientID = $1 AND NOT i.IsDeleted AND (coalesce($2, 0) = 0 OR i.ApPostingCodeId = $2)
+  ORDER BY i.Name
+$$;
+
+-- frmMCBCreateCharge: every client's billing items, with the client's name, for the client and item lists.
+CREATE OR REPLACE FUNCTION MCB_LoadClientBillingItemsFull()
+RETURNS TABLE (BillingItemID integer, BillingItemName text, Name text, BillingTypeID integer, BillingType text, ClientID integer,
+  ClientName varchar, CalcType integer, Description text, FixedAmount numeric(19,4), ItemCount numeric(19,4), Floor numeric(19,4),
+  AmountPer numeric(19,4), GLAccountID integer, CostCenterID integer, StartDate timestamp, EndDate timestamp, ApPostingCodeId integer)
+LANGUAGE sql STABLE AS $$
+  SELECT i.BillingItemID, i.Name, i.Name, i.BillingTypeID, t.BillingTypeName, i.ClientID, c.ClientName, i.CalcType, i.Description,
+    i.FixedAmount, i.ItemCount, i.Floor, i.AmountPer, i.GLAccountID, i.CostCenterID, i.StartDate, i.EndDate, i.ApPostingCodeId
+  FROM MCBBillingItems i JOIN Clients c ON c.ClientID = i.ClientID AND NOT c.IsDeleted
+  LEFT JOIN MCBBillingTypes t ON t.BillingTypeID = i.BillingTypeID
+  WHERE NOT i.IsDeleted
+  ORDER BY c.ClientName, i.Name
+$$;
+
+-- MCBBillingItem.Save: inserts (ID 0) or updates a client's billing item; IsDeleted flags it; the id comes
+-- back in NewID. A date of DateTime.MinValue (no date) is kept as null.
+CREATE OR REPLACE FUNCTION MCB_SaveBillingItem(BillingItemID integer, BillingItemName text, Description text, BillingTypeID integer,
+  ClientID integer, CalcType integer, Amount numeric, AmountPer numeric, Quantity numeric, Floor numeric, GLAccountID integer,
+  CostCenterID integer, StartDate timestamp, EndDate timestamp, IsDeleted boolean, UserID integer, ApPostingCodeId integer,
+  INOUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce($1, 0) > 0 THEN
+    UPDATE MCBBillingItems i SET Name = $2, Description = $3, BillingTypeID = coalesce($4, 0), ClientID = coalesce($5, 0),
+      CalcType = coalesce($6, 0), FixedAmount = coalesce($7, 0), AmountPer = coalesce($8, 0), ItemCount = coalesce($9, 0),
+      Floor = coalesce($10, 0), GLAccountID = coalesce($11, 0), CostCenterID = coalesce($12, 0),
+      StartDate = CASE WHEN $13 > '1900-01-01' THEN $13 END, EndDate = CASE WHEN $14 > '1900-01-01' THEN $14 END,
+      IsDeleted = coalesce($15, false), ModifiedBy = $16, LastModified = LOCALTIMESTAMP, ApPostingCodeId = coalesce($17, 0)
+    WHERE i.BillingItemID = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO MCBBillingItems (Name, Description, BillingTypeID, ClientID, CalcType, FixedAmount, AmountPer, ItemCount, Floor,
+      GLAccountID, CostCenterID, StartDate, EndDate, IsDeleted, CreatedBy, ApPostingCodeId)
+    VALUES ($2, $3, coalesce($4, 0), coalesce($5, 0), coalesce($6, 0), coalesce($7, 0), coalesce($8, 0), coalesce($9, 0), coalesce($10, 0),
+      coalesce($11, 0), coalesce($12, 0), CASE WHEN $13 > '1900-01-01' THEN $13 END, CASE WHEN $14 > '1900-01-01' THEN $14 END,
+      coalesce($15, false), $16, coalesce($17, 0))
+    RETURNING MCBBillingItems.BillingItemID INTO NewID;
+  END IF;
+END $$;
+
+-- frmMCBBillingRecords: the recurring billing records not flagged deleted.
+CREATE OR REPLACE FUNCTION MCB_LoadBillingRecords()
+RETURNS TABLE (BillingRecordID integer, Name text, PostingCodeID integer, TAcctID integer, Description text, BillingTypeID integer,
+  PostingDay integer, Frequency integer, CostCenterID integer, Amount numeric(19,4), Rounding integer)
+LANGUAGE sql STABLE AS $$
+  SELECT r.BillingRecordID, r.Name, r.PostingCodeID, r.TAcctID, r.Description, r.BillingTypeID, r.PostingDay, r.Frequency, r.CostCenterID,
+    r.Amount, r.Rounding
+  FROM MCBBillingRecords r WHERE NOT r.IsDeleted ORDER BY r.Name
+$$;
+
+-- MCBBillingRecord.Save: inserts (ID 0) or updates a billing record; IsDeleted (sent as a number) flags it;
+-- the id comes back in NewID.
+CREATE OR REPLACE FUNCTION MCB_SaveBillingRecord(BillingRecordID integer, Name text, PostingCodeID integer, TAcctID integer,
+  Description text, BillingTypeID integer, PostingDay integer, Frequency integer, CostCenterID integer, IsDeleted bigint,
+  UserID integer, INOUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce($1, 0) > 0 THEN
+    UPDATE MCBBillingRecords r SET Name = $2, PostingCodeID = coalesce($3, 0), TAcctID = coalesce($4, 0), Description = $5,
+      BillingTypeID = coalesce($6, 0), PostingDay = coalesce($7, 1), Frequency = coalesce($8, 0), CostCenterID = coalesce($9, 0),
+      IsDeleted = coalesce($10, 0) <> 0, ModifiedBy = $11, LastModified = LOCALTIMESTAMP
+    WHERE r.BillingRecordID = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO MCBBillingRecords (Name, PostingCodeID, TAcctID, Description, BillingTypeID, PostingDay, Frequency, CostCenterID, IsDeleted, CreatedBy)
+    VALUES ($2, coalesce($3, 0), coalesce($4, 0), $5, coalesce($6, 0), coalesce($7, 1), coalesce($8, 0), coalesce($9, 0), coalesce($10, 0) <> 0, $11)
+    RETURNING MCBBillingRecords.BillingRecordID INTO NewID;
+  END IF;
+END $$;
+
+-- MCBCharge.Save: inserts (ID 0) or updates a charge and writes a history row; an empty CancellationReason
+-- keeps the one it has. The id comes back in NewID.
+CREATE OR REPLACE FUNCTION MCB_SaveCharge(ChargeId integer, ClientId integer, BillingItemID integer, Status integer, Details text,
+  Amount numeric, AmountPer numeric, Quantity integer, Floor integer, UserID integer, CancellationReason text, ChargedBy integer,
+  INOUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce($1, 0) > 0 THEN
+    UPDATE MCBCharges c SET ClientId = $2, BillingItemID = $3, Status = coalesce($4, 0), Details = $5, Amount = coalesce($6, 0),
+      AmountPer = coalesce($7, 0), Quantity = coalesce($8, 0), Floor = coalesce($9, 0), ModifiedBy = $10, LastModified = LOCALTIMESTAMP,
+      CancellationReason = coalesce(nullif($11, ''), c.CancellationReason), ChargedBy = coalesce($12, 0)
+    WHERE c.ChargeId = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO MCBCharges (ClientId, BillingItemID, Status, Details, Amount, AmountPer, Quantity, Floor, CreatedBy, CancellationReason, ChargedBy)
+    VALUES ($2, $3, coalesce($4, 0), $5, coalesce($6, 0), coalesce($7, 0), coalesce($8, 0), coalesce($9, 0), $10, nullif($11, ''), coalesce($12, 0))
+    RETURNING MCBCharges.ChargeId INTO NewID;
+  END IF;
+  INSERT INTO MCBChargeHistory (ChargeId, ClientId, BillingItemID, Status, Details, Amount, AmountPer, Quantity, Floor, CancellationReason, ChargedBy, UserID)
+  SELECT c.ChargeId, c.ClientId, c.BillingItemID, c.Status, c.Details, c.Amount, c.AmountPer, c.Quantity, c.Floor, c.CancellationReason, c.ChargedBy, $10
+  FROM MCBCharges c WHERE c.ChargeId = NewID;
+END $$;
+
+-- frmMCBPendingCharges: the charges filtered by charge, client, billing type, charged-by employee (0: all), status
+-- (-1: all) and creation date range; Status is the status's name, StatusId its number, TotalAmount the fixed
+-- amount plus AmountPer for each item above the floor.
+CREATE OR REPLACE FUNCTION MCB_GetCharges(ChargeID integer, ClientId integer, BillingTypeID integer, UserID integer, Status integer,
+  DateInit timestamp, DateEnd timestamp)
+RETURNS TABLE (ChargeId integer, ClientID integer, ClientName varchar, BillingItemID integer, BillingItemName text, BillingTypeID integer,
+  ChargedBy text, ChargedById integer, DateCreated timestamp, Amount numeric(19,4), AmountPer numeric(19,4), Quantity integer,
+  Floor integer, TotalAmount numeric(19,4), Status text, StatusId integer, Notes text, CancellationReason text, CreatedBy integer)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ChargeId, c.ClientId, cl.ClientName, c.BillingItemID, i.Name, i.BillingTypeID,
+    trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')), c.ChargedBy, c.DateCreated, c.Amount, c.AmountPer, c.Quantity,
+    c.Floor, c.Amount + c.AmountPer * greatest(c.Quantity - c.Floor, 0),
+    CASE c.Status WHEN 0 THEN 'Pending Review' WHEN 1 THEN 'Ready to Post' WHEN 2 THEN 'Posted' WHEN 3 THEN 'Cancelled' END,
+    c.Status, c.Details, c.CancellationReason, coalesce(c.CreatedBy, 0)
+  FROM MCBCharges c
+  LEFT JOIN Clients cl ON cl.ClientID = c.ClientId
+  LEFT JOIN MCBBillingItems i ON i.BillingItemID = c.BillingItemID
+  LEFT JOIN Employees e ON e.EmployeeID = c.ChargedBy
+  WHERE (coalesce($1, 0) = 0 OR c.ChargeId = $1) AND (coalesce($2, 0) = 0 OR c.ClientId = $2)
+    AND (coalesce($3, 0) = 0 OR i.BillingTypeID = $3) AND (coalesce($4, 0) = 0 OR c.ChargedBy = $4)
+    AND (coalesce($5, -1) = -1 OR c.Status = $5)
+    AND ($6 IS NULL OR c.DateCreated >= date_trunc('day', $6)) AND ($7 IS NULL OR c.DateCreated < date_trunc('day', $7) + interval '1 day')
+  ORDER BY c.DateCreated DESC, c.ChargeId DESC
+$$;
+
+-- frmMCBChargeHistory: every saved state of one charge, newest first.
+CREATE OR REPLACE FUNCTION MCB_GetChargeHistory(ChargeID integer)
+RETURNS TABLE (ChargeId integer, ClientName varchar, BillingItemName text, AmountPer numeric(19,4), Quantity integer, Amount numeric(19,4),
+  Floor integer, TotalAmount numeric(19,4), Notes text, DateCreated timestamp, "User" text, Status text, StatusId integer, CancellationReason text)
+LANGUAGE sql STABLE AS $$
+  SELECT h.ChargeId, cl.ClientName, i.Name, h.AmountPer, h.Quantity, h.Amount, h.Floor,
+    h.Amount + h.AmountPer * greatest(h.Quantity - h.Floor, 0), h.Details, h.DateCreated,
+    trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')),
+    CASE h.Status WHEN 0 THEN 'Pending Review' WHEN 1 THEN 'Ready to Post' WHEN 2 THEN 'Posted' WHEN 3 THEN 'Cancelled' END,
+    h.Status, h.CancellationReason
+  FROM MCBChargeHistory h
+  LEFT JOIN Clients cl ON cl.ClientID = h.ClientId
+  LEFT JOIN MCBBillingItems i ON i.BillingItemID = h.BillingItemID
+  LEFT JOIN Employees e ON e.EmployeeID = h.UserID
+  WHERE h.ChargeId = $1
+  ORDER BY h.DateCreated DESC, h.HistoryID DESC
+$$;
+
+-- frmBillingItem: the client's expense accounts (0: the master chart's) for a billing item's GL account.
+CREATE OR REPLACE FUNCTION MCB_LoadExpenseGLAccounts(ClientID integer)
+RETURNS TABLE (AccountID integer, Account text, AccountNumber varchar, AccountName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, coalesce(a.AccountNumber, '') || ' - ' || coalesce(a.AccountName, ''), a.AccountNumber, a.AccountName
+  FROM Accounts a JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID AND t.AccountType = 'Expense'
+  WHERE coalesce(a.ClientID, 0) = coalesce($1, 0) AND NOT coalesce(a.IsDeleted, false)
+  ORDER BY a.AccountNumber
+$$;
+
+-- frmBillingItem: the client's cost centers for a billing item.
+CREATE OR REPLACE FUNCTION MCB_LoadCostCenters(ClientID integer)
+RETURNS TABLE (CostCenterID integer, CostCenter varchar, CostCenterNumber integer)
+LANGUAGE sql STABLE AS $$
+  SELECT c.CostCenterID, c.CostCenterName, c.CostCenterNumber FROM CostCenters c
+  WHERE c.ClientID = $1 AND NOT coalesce(c.IsDeleted, false) ORDER BY c.CostCenterNumber, c.CostCenterName
+$$;
+
+-- frmMCBRunBilling, frmSelectMCBClients: the active clients to bill, each unticked (Selected).
+CREATE OR REPLACE FUNCTION MCB_LoadBillingClients()
+RETURNS TABLE (Selected boolean, ClientID integer, ClientName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT false, c.ClientID, c.ClientName FROM Clients c WHERE NOT c.IsDeleted AND NOT c.InActive ORDER BY c.ClientName
+$$;
+
+-- usMCBChargesDashboard: count and total of the charges in each status (of one client when ClientId is given).
+CREATE OR REPLACE FUNCTION MCB_GetChargesDashboardDetails(ClientId integer DEFAULT NULL)
+RETURNS TABLE (Status integer, TotalItems integer, TotalAmount numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT c.Status, count(*)::integer, sum(c.Amount + c.AmountPer * greatest(c.Quantity - c.Floor, 0))
+  FROM MCBCharges c WHERE $1 IS NULL OR c.ClientId = $1
+  GROUP BY c.Status ORDER BY c.Status
+$$;
+
+-- frmMCBRunBilling: the charges ready to post, with their client, billing item and the billing record of
+-- the item's billing type.
+CREATE OR REPLACE FUNCTION MCB_GetReadyToPostCharges()
+RETURNS TABLE (ChargeId integer, ClientID integer, BillingItemID integer, BillingRecordID integer, Amount numeric(19,4),
+  AmountPer numeric(19,4), Quantity integer, Floor integer, Details text)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ChargeId, c.ClientId, c.BillingItemID,
+    coalesce((SELECT r.BillingRecordID FROM MCBBillingRecords r WHERE r.BillingTypeID = i.BillingTypeID AND NOT r.IsDeleted ORDER BY r.BillingRecordID LIMIT 1), 0),
+    c.Amount, c.AmountPer, c.Quantity, c.Floor, c.Details
+  FROM MCBCharges c JOIN MCBBillingItems i ON i.BillingItemID = c.BillingItemID
+  WHERE c.Status = 1
+  ORDER BY c.ClientId, c.ChargeId
+$$;
+
+-- frmMCBRunBilling: once a client's invoice is posted, its ready-to-post charges of that billing item become posted.
+CREATE OR REPLACE FUNCTION MCB_PostCharge(BillingItemID integer, ClientId integer, Amount numeric, AmountPer numeric, Quantity integer,
+  UserId integer) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE MCBCharges c SET Status = 2, ModifiedBy = $6, LastModified = LOCALTIMESTAMP
+  WHERE c.BillingItemID = $1 AND c.ClientId = $2 AND c.Status = 1;
+  INSERT INTO MCBChargeHistory (ChargeId, ClientId, BillingItemID, Status, Details, Amount, AmountPer, Quantity, Floor, CancellationReason, ChargedBy, UserID)
+  SELECT c.ChargeId, c.ClientId, c.BillingItemID, c.Status, c.Details, c.Amount, c.AmountPer, c.Quantity, c.Floor, c.CancellationReason, c.ChargedBy, $6
+  FROM MCBCharges c WHERE c.BillingItemID = $1 AND c.ClientId = $2 AND c.Status = 2 AND c.ModifiedBy = $6 AND c.LastModified = LOCALTIMESTAMP;
+END $$;
+
+-- frmMCBBillingRecord: the clients (with their ids and names), and in a second result set each client's
+-- billing types (the types of its billing items), handed over as two cursors.
+CREATE OR REPLACE FUNCTION MCB_LoadClientsAndBilling()
+RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+BEGIN
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'mcb_loadclientsandbilling_clients') THEN EXECUTE 'CLOSE mcb_loadclientsandbilling_clients'; END IF;
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'mcb_loadclientsandbilling_types') THEN EXECUTE 'CLOSE mcb_loadclientsandbilling_types'; END IF;
+  EXECUTE 'DECLARE mcb_loadclientsandbilling_clients CURSOR WITH HOLD FOR
+    SELECT c.ClientID, c.ClientName FROM Clients c WHERE NOT c.IsDeleted AND NOT c.InActive ORDER BY c.ClientName';
+  EXECUTE 'DECLARE mcb_loadclientsandbilling_types CURSOR WITH HOLD FOR
+    SELECT DISTINCT i.ClientID, i.BillingTypeID FROM MCBBillingItems i WHERE NOT i.IsDeleted ORDER BY i.ClientID, i.BillingTypeID';
+  RETURN NEXT 'mcb_loadclientsandbilling_clients';
+  RETURN NEXT 'mcb_loadclientsandbilling_types';
+END $$;
+
+-- TimeEntry.Save: inserts (TimeID 0) or updates a time entry; IsDeleted flags it; the id comes back in NewID.
+CREATE OR REPLACE FUNCTION TT_SaveTimeEntry(TimeID integer, ClientID integer, TimeSpan integer, EntryDate timestamp, WorkUserID integer,
+  Description text, IsBillable boolean, Status text, TimeTypeID integer, Rate integer, IsDeleted boolean, UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce($1, 0) > 0 THEN
+    UPDATE TimeEntries t SET ClientID = $2, TimeSpan = $3, EntryDate = $4, WorkUserID = $5, Description = $6, IsBillable = coalesce($7, false),
+      Status = $8, TimeTypeID = $9, Rate = $10, IsDeleted = coalesce($11, false), ModifiedBy = $12, LastModified = LOCALTIMESTAMP
+    WHERE t.TimeID = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO TimeEntries (ClientID, TimeSpan, EntryDate, WorkUserID, Description, IsBillable, Status, TimeTypeID, Rate, IsDeleted, CreatedBy)
+    VALUES ($2, $3, $4, $5, $6, coalesce($7, false), $8, $9, $10, coalesce($11, false), $12)
+    RETURNING TimeEntries.TimeID INTO NewID;
+  END IF;
+END $$;
+
+-- TimeEntry.Delete: flags the entry deleted.
+CREATE OR REPLACE FUNCTION TT_DeleteTimeEntry(TimeID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE TimeEntries t SET IsDeleted = true, LastModified = LOCALTIMESTAMP WHERE t.TimeID = $1
+$$;
+
+-- McbMasterClientDefaults.Load: the import definition's billing defaults, one row per client detail with
+-- that client's billing item (its columns null when the item is gone); a header without details gives one row.
+CREATE OR REPLACE FUNCTION MCB_GetImportClientDefaults(ImportDefinitionID integer)
+RETURNS TABLE (ImportClientDefaultId integer, BillingTypeID integer, PostingCodeId integer, BillingTypeName text, PostingCode varchar,
+  TAcctID integer, TransactionAccount varchar, CorporateCostCenterID integer, CorporateCostCenterName varchar, Floor numeric(19,4),
+  ClientID integer, BillingItemID integer, Name text, Description text, CalcType integer, FixedAmount numeric(19,4),
+  AmountPer numeric(19,4), ItemCount numeric(19,4), GLAccountID integer, CostCenterID integer, StartDate timestamp, EndDate timestamp,
+  ApPostingCodeId integer)
+LANGUAGE sql STABLE AS $$
+  SELECT d.ImportClientDefaultId, d.BillingTypeID, d.PostingCodeID, t.BillingTypeName, p.PostingCode, d.TAcctID, ta.TAcctName,
+    d.CostCenterID, cc.CostCenterName, d.Floor, x.ClientID, x.BillingItemID, i.Name, i.Description, i.CalcType, i.FixedAmount,
+    i.AmountPer, i.ItemCount, i.GLAccountID, i.CostCenterID, i.StartDate, i.EndDate, i.ApPostingCodeId
+  FROM MCBImportClientDefaults d
+  LEFT JOIN MCBBillingTypes t ON t.BillingTypeID = d.BillingTypeID
+  LEFT JOIN PostingCodes p ON p.PostingCodeID = d.PostingCodeID
+  LEFT JOIN TransactionAccounts ta ON ta.TAcctID = d.TAcctID
+  LEFT JOIN CostCenters cc ON cc.CostCenterID = d.CostCenterID
+  LEFT JOIN MCBImportClientDefaultDetails x ON x.ImportClientDefaultId = d.ImportClientDefaultId
+  LEFT JOIN MCBBillingItems i ON i.BillingItemID = x.BillingItemID AND NOT i.IsDeleted
+  WHERE d.ImportDefinitionID = $1
+  ORDER BY d.ImportClientDefaultId, x.ClientID
+$$;
+
+-- McbMasterClientDefaults.Save: inserts (ID 0) or updates the import definition's billing defaults; the id
+-- comes back in NewID.
+CREATE OR REPLACE FUNCTION MCB_SaveImportClientDefaults(ImportClientDefaultId integer, ImportDefinitionID integer, BillingTypeID integer,
+  PostingCodeID integer, CostCenterID integer, Floor integer, TAcctID integer, UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce($1, 0) > 0 THEN
+    UPDATE MCBImportClientDefaults d SET ImportDefinitionID = $2, BillingTypeID = coalesce($3, 0), PostingCodeID = coalesce($4, 0),
+      CostCenterID = coalesce($5, 0), Floor = coalesce($6, 0), TAcctID = coalesce($7, 0), ModifiedBy = $8, LastModified = LOCALTIMESTAMP
+    WHERE d.ImportClientDefaultId = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO MCBImportClientDefaults (ImportDefinitionID, BillingTypeID, PostingCodeID, CostCenterID, Floor, TAcctID, CreatedBy)
+    VALUES ($2, coalesce($3, 0), coalesce($4, 0), coalesce($5, 0), coalesce($6, 0), coalesce($7, 0), $8)
+    RETURNING MCBImportClientDefaults.ImportClientDefaultId INTO NewID;
+  END IF;
+END $$;
+
+-- McbClientDefaultDetails.Save: sets the billing item a client uses under the import defaults.
+CREATE OR REPLACE FUNCTION MCB_SaveImportClientDefaultDetails(ImportClientDefaultId integer, ClientID integer, BillingItemID integer)
+RETURNS void LANGUAGE sql AS $$
+  INSERT INTO MCBImportClientDefaultDetails (ImportClientDefaultId, ClientID, BillingItemID) VALUES ($1, coalesce($2, 0), coalesce($3, 0))
+  ON CONFLICT (ImportClientDefaultId, ClientID) DO UPDATE SET BillingItemID = EXCLUDED.BillingItemID
+$$;
+
+-- ExpenseGlValidator (table input @ClientIDs, handed over as an array of its IDs): each client's live
+-- expense accounts.
+CREATE OR REPLACE FUNCTION MCB_LoadExpenseGLByClients(ClientIDs integer[])
+RETURNS TABLE (ClientID integer, AccountID integer, AccountNumber varchar, AccountName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.ClientID, a.AccountID, a.AccountNumber, a.AccountName
+  FROM Accounts a JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID AND t.AccountType = 'Expense'
+  WHERE a.ClientID = ANY ($1) AND NOT coalesce(a.IsDeleted, false) AND NOT coalesce(a.Inactive, false)
+  ORDER BY a.ClientID, a.AccountNumber
+$$;
+
+-- frmMCBPendingCharges (table input @ChargesIds, handed over as an array of its IDs): sets the charges'
+-- status (a cancellation keeps its reason) and writes a history row for each.
+CREATE OR REPLACE FUNCTION MCB_UpdateChargesStatus(ChargesIds integer[], UserId integer, Status integer, CancellationReason text)
+RETURNS void LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE MCBCharges c SET Status = $3, ModifiedBy = $2, LastModified = LOCALTIMESTAMP,
+    CancellationReason = CASE WHEN $3 = 3 THEN nullif($4, '') ELSE c.CancellationReason END
+  WHERE c.ChargeId = ANY ($1);
+  INSERT INTO MCBChargeHistory (ChargeId, ClientId, BillingItemID, Status, Details, Amount, AmountPer, Quantity, Floor, CancellationReason, ChargedBy, UserID)
+  SELECT c.ChargeId, c.ClientId, c.BillingItemID, c.Status, c.Details, c.Amount, c.AmountPer, c.Quantity, c.Floor, c.CancellationReason, c.ChargedBy, $2
+  FROM MCBCharges c WHERE c.ChargeId = ANY ($1);
+END $$;
+
+-- frmMCBRunBilling, FrmMCBAREntry: links an AR transaction to the invoice line item it bills (and the billing record).
+CREATE OR REPLACE FUNCTION MCB_SaveARTLineItemLink(ARTransactionID integer, LineItemID integer, InvoiceID integer, BillingRecordID integer)
+RETURNS void LANGUAGE sql AS $$
+  INSERT INTO MCBARTLineItemLinks (ARTransactionID, LineItemID, InvoiceID, BillingRecordID) VALUES ($1, $2, $3, coalesce($4, 0))
+$$;
+
+-- frmMCBRunBilling: the vendor set up as the corporate accounting payee (the vendor of the billing invoices).
+CREATE OR REPLACE FUNCTION MCB_LoadCorpAcctVendor()
+RETURNS SETOF Vendors LANGUAGE sql STABLE AS $$
+  SELECT * FROM Vendors v WHERE v.CorporateAccountingPayee AND NOT coalesce(v.IsDeleted, false) ORDER BY v.VendorID LIMIT 1
+$$;
+
+-- frmMCBRunBilling: the billing records to pick for a run (unticked), with their frequency's name.
+CREATE OR REPLACE FUNCTION MCB_LoadClientBillingRecords()
+RETURNS TABLE (Selected boolean, BillingRecordID integer, BillingRecord text, Frecuency text, BillingTypeID integer, PostingCodeID integer,
+  TAcctID integer, CostCenterID integer, PostingDay integer)
+LANGUAGE sql STABLE AS $$
+  SELECT false, r.BillingRecordID, r.Name,
+    CASE r.Frequency WHEN 0 THEN 'Monthly' WHEN 1 THEN 'Quarterly' WHEN 2 THEN 'Semi-Annually' WHEN 3 THEN 'Annually' WHEN 4 THEN 'Daily' WHEN 5 THEN 'Triannually' END,
+    r.BillingTypeID, r.PostingCodeID, r.TAcctID, r.CostCenterID, r.PostingDay
+  FROM MCBBillingRecords r WHERE NOT r.IsDeleted ORDER BY r.Name
+$$;
+
+-- frmMCBRunBilling (BillRun.Save): records that a client was billed under a billing record.
+CREATE OR REPLACE FUNCTION MCB_SaveBillRun(BillingRecordID integer, ClientID integer, PostDate timestamp, RunDate timestamp)
+RETURNS void LANGUAGE sql AS $$
+  INSERT INTO MCBBillRuns (BillingRecordID, ClientID, PostDate, RunDate) VALUES (coalesce($1, 0), coalesce($2, 0), $3, $4)
+$$;
+
+-- frmMCBRunBilling: what a run can bill: each live billing item of each active association (the corporate
+-- client, MainModule 5, left out) under each billing record of the item's billing type, with the corporate
+-- client (MCBClientID) and its AR basis, the record's posting code, transaction account and cost center
+-- (CorporateCostCenterID), the item's amounts, expense account and cost center, the corporate payee vendor
+-- (PayeeID, PayeeName), the client's AP account and basis, the bank account of its last payment, and the
+-- last posting date of the record for the client.
+CREATE OR REPLACE FUNCTION MCB_LoadBillingRecordsForPosting()
+RETURNS TABLE (MCBClientID integer, ClientID integer, ClientName varchar, ClientCode varchar, ARBasis integer, BillingRecordID integer,
+  BillingItemID integer, BillingType text, Description text, CalcType integer, Amount numeric(19,4), AmountPer numeric(19,4),
+  Quantity numeric(19,4), Floor numeric(19,4), TotalAmount numeric(19,4), GLAccountID integer, CostCenterID integer,
+  CorporateCostCenterID integer, PostingCodeID integer, TAcctID integer, PayeeID integer, PayeeName varchar, APGLAccountID integer,
+  APBasis integer, LastPaymentGLAccountID integer, LastPostedDate timestamp)
+LANGUAGE sql STABLE AS $$
+  WITH corp AS (SELECT c.ClientID, c.ARBasis FROM Clients c WHERE c.MainModule = 5 AND NOT c.IsDeleted ORDER BY c.ClientID LIMIT 1),
+       payee AS (SELECT v.VendorID, v.CompanyName FROM Vendors v WHERE v.CorporateAccountingPayee AND NOT coalesce(v.IsDeleted, false) ORDER BY v.VendorID LIMIT 1)
+  SELECT coalesce((SELECT corp.ClientID FROM corp), 0), c.ClientID, c.ClientName, c.ClientCode, coalesce((SELECT corp.ARBasis FROM corp), 0),
+    r.BillingRecordID, i.BillingItemID, i.Name, i.Description, i.CalcType, i.FixedAmount, i.AmountPer, i.ItemCount, i.Floor,
+    i.FixedAmount + i.AmountPer * greatest(i.ItemCount - i.Floor, 0), i.GLAccountID, i.CostCenterID, r.CostCenterID, r.PostingCodeID, r.TAcctID,
+    coalesce((SELECT payee.VendorID FROM payee), 0), (SELECT payee.CompanyName FROM payee), coalesce(c.APGLAccountID, 0), coalesce(c.APBasis, 0),
+    coalesce((SELECT p.PaymentGLAccountID FROM Payments p WHERE p.ClientID = c.ClientID AND coalesce(p.PaymentGLAccountID, 0) <> 0
+              ORDER BY p.PaymentDate DESC NULLS LAST, p.PaymentID DESC LIMIT 1), 0),
+    (SELECT max(b.PostDate) FROM MCBBillRuns b WHERE b.BillingRecordID = r.BillingRecordID AND b.ClientID = c.ClientID)
+  FROM MCBBillingItems i
+  JOIN Clients c ON c.ClientID = i.ClientID AND NOT c.IsDeleted AND NOT c.InActive AND c.MainModule <> 5
+  JOIN MCBBillingRecords r ON r.BillingTypeID = i.BillingTypeID AND NOT r.IsDeleted
+  WHERE NOT i.IsDeleted AND (i.StartDate IS NULL OR i.StartDate <= LOCALTIMESTAMP) AND (i.EndDate IS NULL OR i.EndDate >= date_trunc('day', LOCALTIMESTAMP))
+  ORDER BY c.ClientName, r.Name, i.Name
+$$;
+
+-- frmMCBRunBilling: each client's invoice workflow steps (the billing invoices are created at its level).
+CREATE OR REPLACE FUNCTION MCB_LoadClientWorkflows()
+RETURNS TABLE (ClientID integer, Received boolean, Validated boolean, OnHold boolean, PostedToGL boolean, APApproved boolean, MgrApproved boolean,
+  BoardApproved boolean, ReadyToPay boolean, AutoCheck boolean, APApprovedNum integer, MgrApprovedNum integer, BoardApprovedNum integer)
+LANGUAGE sql STABLE AS $$
+  SELECT w.ClientID, coalesce(w.Received, false), coalesce(w.Validated, false), coalesce(w.OnHold, false), coalesce(w.PostedToGL, false),
+    coalesce(w.APApproved, false), coalesce(w.MgrApproved, false), coalesce(w.BoardApproved, false), coalesce(w.ReadyToPay, false),
+    coalesce(w.AutoCheck, false), coalesce(w.APApprovedNum, 0), coalesce(w.MgrApprovedNum, 0), coalesce(w.BoardApprovedNum, 0)
+  FROM PaymentWorkflowDefinitions w ORDER BY w.ClientID, w.WorkflowID
+$$;
+
+-- frmMCBPropagateBillingMatrixTemplate: copies a template billing item into a client's billing matrix with the
+-- client's values: updates the client's item made from that template, or adds one.
+CREATE OR REPLACE FUNCTION MCB_PropagateBillingItemTemplate(ClientID bigint, BillingItemID bigint, UserID integer, GLAccountID bigint,
+  Amount numeric, AmountPer numeric, Quantity numeric, Floor numeric, Description text, BillingTypeID integer, CalcType integer,
+  BillingItemName text, CostCenterID bigint, PostingCodeId integer, StartDate timestamp, EndDate timestamp)
+RETURNS void LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE MCBBillingItems i SET Name = $12, Description = $9, BillingTypeID = coalesce($10, 0), CalcType = coalesce($11, 0),
+    FixedAmount = coalesce($5, 0), AmountPer = coalesce($6, 0), ItemCount = coalesce($7, 0), Floor = coalesce($8, 0),
+    GLAccountID = coalesce($4, 0), CostCenterID = coalesce($13, 0), ApPostingCodeId = coalesce($14, 0),
+    StartDate = CASE WHEN $15 > '1900-01-01' THEN $15 END, EndDate = CASE WHEN $16 > '1900-01-01' THEN $16 END,
+    ModifiedBy = $3, LastModified = LOCALTIMESTAMP
+  WHERE i.ClientID = $1 AND i.TemplateBillingItemID = $2 AND NOT i.IsDeleted;
+  IF NOT FOUND THEN
+    INSERT INTO MCBBillingItems (Name, Description, BillingTypeID, ClientID, CalcType, FixedAmount, AmountPer, ItemCount, Floor, GLAccountID,
+      CostCenterID, ApPostingCodeId, StartDate, EndDate, TemplateBillingItemID, CreatedBy)
+    VALUES ($12, $9, coalesce($10, 0), $1, coalesce($11, 0), coalesce($5, 0), coalesce($6, 0), coalesce($7, 0), coalesce($8, 0), coalesce($4, 0),
+      coalesce($13, 0), coalesce($14, 0), CASE WHEN $15 > '1900-01-01' THEN $15 END, CASE WHEN $16 > '1900-01-01' THEN $16 END, $2, $3);
+  END IF;
+END $$;
+
+-- ReportDataGen.GetInvoiceCounts: per client, the number and total of its live invoices dated in the range.
+CREATE OR REPLACE FUNCTION MCB_InvoiceReport(StartDate timestamp, EndDate timestamp)
+RETURNS TABLE (ClientID integer, ClientName varchar, InvoiceCount integer, InvoiceAmount numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName, count(i.InvoiceID)::integer, coalesce(sum(i.Amount), 0)
+  FROM Clients c JOIN Invoices i ON i.ClientID = c.ClientID AND NOT coalesce(i.IsDeleted, false) AND NOT coalesce(i.Voided, false)
+    AND i.InvoiceDate >= date_trunc('day', $1) AND i.InvoiceDate < date_trunc('day', $2) + interval '1 day'
+  WHERE NOT c.IsDeleted
+  GROUP BY c.ClientID, c.ClientName ORDER BY c.ClientName
+$$;
+
+-- ReportDataGen.GetMgmtFeeCounts: per client, the management fees billed to it (invoice lines of billing runs
+-- under billing records of a management-fee billing type) on invoices dated in the range.
+CREATE OR REPLACE FUNCTION MCB_RPT_LoadMgmtFeeData(StartDate timestamp, EndDate timestamp)
+RETURNS TABLE (ClientID integer, ClientName varchar, AmountCharged numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName, sum(li.Amount)
+  FROM MCBARTLineItemLinks l
+  JOIN InvoiceLineItems li ON li.LineItemID = l.LineItemID
+  JOIN Invoices i ON i.InvoiceID = l.InvoiceID AND NOT coalesce(i.IsDeleted, false) AND NOT coalesce(i.Voided, false)
+  JOIN Clients c ON c.ClientID = i.ClientID
+  JOIN MCBBillingRecords r ON r.BillingRecordID = l.BillingRecordID
+  JOIN MCBBillingTypes t ON t.BillingTypeID = r.BillingTypeID AND t.BillingTypeType = 0
+  WHERE NOT l.IsDeleted AND i.InvoiceDate >= date_trunc('day', $1) AND i.InvoiceDate < date_trunc('day', $2) + interval '1 day'
+  GROUP BY c.ClientID, c.ClientName ORDER BY c.ClientName
+$$;
+
+-- frmViewMCBARTransactionRecord (a refund): the ledger lines of the refund invoice's GL transaction.
+CREATE OR REPLACE FUNCTION MCB_LoadGLEntriesByInvoice(InvoiceID integer)
+RETURNS TABLE (GLID integer, PostingDate timestamp, AccountID integer, AccountName varchar, CostCenterName varchar, Description varchar,
+  Debit boolean, Amount numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT e.* FROM Invoices i, LATERAL LoadGLEntries(i.GLTransactionID) e WHERE i.InvoiceID = $1
+$$;
+
+-- frmMCBClientTransactionAccounts: the corporate accounting transaction accounts, with the client's link to each
+-- (IsDefault, LinkIsDeleted; null when not linked).
+CREATE OR REPLACE FUNCTION MCB_LoadClientTransactionAccountsLinking(ClientID integer)
+RETURNS TABLE (TAcctID integer, TAcctName varchar, Description text, DefaultLinkToClient boolean, InterestBearing boolean, Interest numeric,
+  ACHOutputAccount boolean, SecDeposit boolean, IsCorpAcctTA boolean, IsDefault boolean, LinkIsDeleted boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT t.TAcctID, t.TAcctName::varchar, t.Description::text, t.DefaultLinkToClient, t.InterestBearing, t.Interest, t.ACHOutputAccount,
+    t.SecDeposit, t.IsCorpAcctTA, coalesce(l.IsDefault, false), l.IsDeleted
+  FROM TransactionAccounts t LEFT JOIN LinkClientToTransactionAccount l ON l.TAcctID = t.TAcctID AND l.ClientID = $1
+  WHERE NOT t.IsDeleted AND t.IsCorpAcctTA ORDER BY t.TAcctName
+$$;
+
+-- frmChangeCorpClientAccountingInfo: the client's liability accounts for its accounts payable GL account.
+CREATE OR REPLACE FUNCTION LoadAPAccounts(ClientID integer)
+RETURNS TABLE (AccountID integer, DisplayName text, AccountNumber varchar, AccountName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, coalesce(a.AccountNumber, '') || ' - ' || coalesce(a.AccountName, ''), a.AccountNumber, a.AccountName
+  FROM Accounts a JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID AND t.AccountType = 'Liability'
+  WHERE a.ClientID = $1 AND NOT coalesce(a.IsDeleted, false) AND NOT coalesce(a.Inactive, false)
+  ORDER BY a.AccountNumber
+$$;
+
+-- frmGLViewer: whether the GL transaction is a check (a payment posted it); column b.
+CREATE OR REPLACE FUNCTION IsCheckEntry(Source integer, GLTransactionID integer)
+RETURNS TABLE (b boolean) LANGUAGE sql STABLE AS $$
+  SELECT EXISTS (SELECT 1 FROM Payments p WHERE coalesce($2, 0) > 0 AND p.GLTransactionID = $2 AND NOT coalesce(p.IsDeleted, false))
+$$;
+
+-- frmBankManagement: the integration partners with their visibility.
+CREATE OR REPLACE FUNCTION LoadIntegrationPartners()
+RETURNS TABLE (IntegrationPartnerID integer, CompanyName varchar, Visibility varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT p.IntegrationPartnerID, p.CompanyName, p.Visibility FROM IntegrationPartners p ORDER BY p.CompanyName
+$$;

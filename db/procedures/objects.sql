@@ -2631,3 +2631,777 @@ CREATE OR REPLACE FUNCTION InsertErrorLog(p_RefType integer, p_RefID integer, p_
 LANGUAGE sql AS $$
   INSERT INTO ErrorLog (RefType, RefID, Text) VALUES ($1, $2, $3)
 $$;
+
+-- ===== Bank integration lookups (through an account's bank) =====
+
+-- "EXEC IsBankAdvancedIntegration <AccountID>" -> the integration the account's bank uses (0: none; scalar).
+CREATE OR REPLACE FUNCTION IsBankAdvancedIntegration(p_AccountID integer) RETURNS TABLE (UseAdvancedIntegration integer)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce((SELECT b.UseAdvancedIntegration FROM Accounts a JOIN Banks b ON b.BankID = a.BankID WHERE a.AccountID = $1), 0)
+$$;
+
+-- "EXEC IsBankELMENIA <AccountID>" -> true when the account's bank holds a lockbox company ID (scalar).
+CREATE OR REPLACE FUNCTION IsBankELMENIA(p_AccountID integer) RETURNS TABLE (IsELMENIA boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce((SELECT coalesce(b.ELMENIAMgmtCoID, '') <> '' FROM Accounts a JOIN Banks b ON b.BankID = a.BankID WHERE a.AccountID = $1), false)
+$$;
+
+-- "EXEC IsBankQUAVENO <AccountID>, <CheckForNoPositivePay>" -> true when the account's bank holds a positive
+-- pay company ID (and, when asked, does not turn positive pay off; scalar).
+CREATE OR REPLACE FUNCTION IsBankQUAVENO(p_AccountID integer, p_CheckForNoPositivePay integer) RETURNS TABLE (IsQUAVENO boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce((SELECT coalesce(b.PPBIBEBCompanyID, '') <> '' AND NOT ($2 <> 0 AND b.NoPositivePay)
+                   FROM Accounts a JOIN Banks b ON b.BankID = a.BankID WHERE a.AccountID = $1), false)
+$$;
+
+-- "EXEC IsBankIntegrationPartner <AccountID>" -> true when the account's bank has an integration partner (scalar).
+CREATE OR REPLACE FUNCTION IsBankIntegrationPartner(p_AccountID integer) RETURNS TABLE (IsPartner boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce((SELECT b.IntegrationPartnerID > 0 FROM Accounts a JOIN Banks b ON b.BankID = a.BankID WHERE a.AccountID = $1), false)
+$$;
+
+-- "EXEC GetAABAPIInfo <RefType>, <RefID>" -> the lockbox keys (ELMENIAMgmtCoAuthKey, MgmtCoID) of the bank
+-- (RefID a bank) or of an account's bank.
+CREATE OR REPLACE FUNCTION GetAABAPIInfo(p_RefType integer, p_RefID integer) RETURNS TABLE (ELMENIAMgmtCoAuthKey varchar, MgmtCoID varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT b.ELMENIAMgmtCoAuthKey::varchar, coalesce(b.ELMENIAMgmtCoID, b.MgmtCoID)::varchar FROM Banks b
+  WHERE b.BankID = coalesce((SELECT a.BankID FROM Accounts a WHERE a.AccountID = $2 AND $1 <> 0), $2)
+$$;
+
+-- "EXEC GetPPBIAPIInfo <RefType>, <RefID>" -> the positive pay keys (PPBIBEBCompanyID, PPBIAPICode, PPBIPWD) of the
+-- bank (RefID a bank) or of an account's bank.
+CREATE OR REPLACE FUNCTION GetPPBIAPIInfo(p_RefType integer, p_RefID integer) RETURNS TABLE (PPBIBEBCompanyID varchar, PPBIAPICode varchar, PPBIPWD varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT b.PPBIBEBCompanyID::varchar, b.PPBIAPICode::varchar, b.PPBIPWD::varchar FROM Banks b
+  WHERE b.BankID = coalesce((SELECT a.BankID FROM Accounts a WHERE a.AccountID = $2 AND $1 <> 0), $2)
+$$;
+
+-- "EXEC GetQUAVENOBankInfo <AccountID>" -> RoutingNumber, BankAccountNumber of the account.
+CREATE OR REPLACE FUNCTION GetQUAVENOBankInfo(p_AccountID integer) RETURNS TABLE (RoutingNumber varchar, BankAccountNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT b.RoutingNumber::varchar, a.BankAccountNumber::varchar FROM Accounts a JOIN Banks b ON b.BankID = a.BankID WHERE a.AccountID = $1
+$$;
+
+-- "EXEC GetELMENIABankInfo <AccountID>" -> BankAccountNumber, RoutingNumber of the account.
+CREATE OR REPLACE FUNCTION GetELMENIABankInfo(p_AccountID integer) RETURNS TABLE (BankAccountNumber varchar, RoutingNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.BankAccountNumber::varchar, b.RoutingNumber::varchar FROM Accounts a JOIN Banks b ON b.BankID = a.BankID WHERE a.AccountID = $1
+$$;
+
+-- The lockbox files: "EXEC GetAutoLockboxSource <ARTransactionID>" -> the integration of the bank the
+-- payment's debit account is kept at (scalar).
+CREATE OR REPLACE FUNCTION GetAutoLockboxSource(p_ARTransactionID integer) RETURNS TABLE (UseAdvancedIntegration integer)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce((SELECT b.UseAdvancedIntegration FROM ARTransactions t JOIN Accounts a ON a.AccountID = t.DebitAccountID JOIN Banks b ON b.BankID = a.BankID
+                   WHERE t.ARTransactionID = $1), 0)
+$$;
+
+-- "GetBankIdForArDebitTransaction" (@in_ArTransactionID) -> the bank of the payment's debit account (scalar).
+CREATE OR REPLACE FUNCTION GetBankIdForArDebitTransaction(p_ARTransactionID integer) RETURNS TABLE (BankID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT a.BankID FROM ARTransactions t JOIN Accounts a ON a.AccountID = t.DebitAccountID WHERE t.ARTransactionID = $1
+$$;
+
+-- The bank account requests (CommonFunctions): "SaveBankAccountRequest2" (@in_AccountID, @in_SubmitDate,
+-- @in_AccountNumber, @in_Status, @in_UserID, @io_RequestID in and out).
+CREATE OR REPLACE FUNCTION SaveBankAccountRequest2(p_AccountID integer, p_SubmitDate timestamp, p_AccountNumber varchar, p_Status integer,
+  p_UserID integer, p_RequestID integer, OUT io_RequestID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_RequestID, 0) > 0 THEN
+    UPDATE BankAccountRequests SET AccountID = p_AccountID, SubmittedDate = p_SubmitDate, AccountNumber = p_AccountNumber, Status = p_Status WHERE RequestID = p_RequestID;
+    io_RequestID := p_RequestID;
+  ELSE
+    INSERT INTO BankAccountRequests (AccountID, SubmittedDate, AccountNumber, Status, UserID) VALUES (p_AccountID, p_SubmitDate, p_AccountNumber, p_Status, p_UserID)
+    RETURNING RequestID INTO io_RequestID;
+  END IF;
+  UPDATE Accounts SET BankAccountRequestID = io_RequestID WHERE AccountID = p_AccountID;
+END $$;
+
+-- "GetBankAccountRequest" (@in_RequestID).
+CREATE OR REPLACE FUNCTION GetBankAccountRequest(p_RequestID integer) RETURNS SETOF BankAccountRequests
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM BankAccountRequests r WHERE r.RequestID = $1
+$$;
+
+-- "GetPendingBankAccountRequests" -> the requests not yet answered (Status 0).
+CREATE OR REPLACE FUNCTION GetPendingBankAccountRequests() RETURNS SETOF BankAccountRequests
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM BankAccountRequests r WHERE r.Status = 0 ORDER BY r.SubmittedDate, r.RequestID
+$$;
+
+-- The transaction forms: "EXEC GetTransactionConfirmationToken" -> a new token for a transaction about to be written (scalar).
+CREATE OR REPLACE FUNCTION GetTransactionConfirmationToken() RETURNS TABLE (TokenID integer)
+LANGUAGE sql AS $$
+  INSERT INTO GLTransactionConfirmations (Success) VALUES (false) RETURNING TCID
+$$;
+
+-- "EXEC GetTransactionConfirmationTokenFromID <TokenID>" -> 1 when the token's transaction was written (scalar).
+CREATE OR REPLACE FUNCTION GetTransactionConfirmationTokenFromID(p_TokenID integer) RETURNS TABLE (Confirmed integer)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce((SELECT CASE WHEN t.Success THEN 1 ELSE 0 END FROM GLTransactionConfirmations t WHERE t.TCID = $1), 0)
+$$;
+
+-- GL, frmBankTransfer, frmMultiJEs: "EXEC FinalizeTransactionConfirmation <TokenID>" marks the token's transaction written.
+CREATE OR REPLACE FUNCTION FinalizeTransactionConfirmation(p_TokenID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE GLTransactionConfirmations SET Success = true, ConfirmedDate = LOCALTIMESTAMP WHERE TCID = $1
+$$;
+
+-- Transaction accounts: "GetSystemTAccts" -> TAcctID, SystemTAcctID of the accounts the system keys.
+CREATE OR REPLACE FUNCTION GetSystemTAccts() RETURNS TABLE (TAcctID integer, SystemTAcctID varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT t.TAcctID, t.SystemTAcctID::varchar FROM TransactionAccounts t WHERE coalesce(t.SystemTAcctID, '') <> '' AND NOT t.IsDeleted ORDER BY t.TAcctID
+$$;
+
+-- Template.LoadStats: "EXEC GetTemplateStats <TemplateID>" -> LastDate, Count of the letters printed from it.
+CREATE OR REPLACE FUNCTION GetTemplateStats(p_TemplateID integer) RETURNS TABLE (LastDate timestamp, Count integer)
+LANGUAGE sql STABLE AS $$
+  SELECT max(p.DatePrinted), count(*)::integer FROM PrintedDocuments p WHERE p.TemplateID = $1 AND NOT p.IsDeleted
+$$;
+
+-- Billing: "GetTotalSQFootage" (@ClientID, @BillingRecordID) -> the billable square feet of the client's homes (scalar).
+CREATE OR REPLACE FUNCTION GetTotalSQFootage(p_ClientID integer, p_BillingRecordID integer) RETURNS TABLE (TotalSQFT integer)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(sum(u.BillableSQFT), 0)::integer FROM Units u WHERE u.ClientID = $1 AND NOT u.IsDeleted AND NOT u.InActive
+$$;
+
+-- ACHPaymentPlan: "EXEC GetOneTimeACHPaymentStatus <ACHPaymentPlanID>" -> the one-time plan's draft status (scalar).
+CREATE OR REPLACE FUNCTION GetOneTimeACHPaymentStatus(p_PlanID integer) RETURNS TABLE (OneTimeStatus integer)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce((SELECT p.OneTimeStatus FROM ACHPaymentPlans p WHERE p.ACHPaymentPlanID = $1), 0)
+$$;
+
+-- ARTransaction.Post (refund): "GetPaymentCostCenterForRefund" (@ARTransPaymentID) -> the payment's cost center (scalar).
+CREATE OR REPLACE FUNCTION GetPaymentCostCenterForRefund(p_ARTransPaymentID integer) RETURNS TABLE (CostCenterID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce((SELECT a.CCID FROM ARTransactions a WHERE a.ARTransactionID = $1), 0)
+$$;
+
+-- Violation letters: "EXEC GetUnitAccountViolationLetterHold <UnitAccountID>" -> 1 when the account's
+-- violation letters are held (scalar).
+CREATE OR REPLACE FUNCTION GetUnitAccountViolationLetterHold(p_UnitAccountID integer) RETURNS TABLE (LetterHold integer)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce((SELECT CASE WHEN ua.ViolationLetterHold THEN 1 ELSE 0 END FROM UnitAccounts ua WHERE ua.UnitAccountID = $1), 0)
+$$;
+
+-- Violation.MassAdvance: "GetMassViolationAdvancementProperties" (@ViolationID) -> the client's compliance
+-- posting code with its cost centers and transaction account (ClientCCID, GroupCCID, ClientTAID).
+CREATE OR REPLACE FUNCTION GetMassViolationAdvancementProperties(p_ViolationID integer) RETURNS TABLE (PostingCodeID integer, PostingCode varchar,
+  LineItemDescription varchar, DescriptionOfUse text, ACHFlag boolean, DebitGLAcctID integer, CreditGLAcctID integer, Type integer,
+  CostCenterID integer, ClientID integer, Precedence integer, LockBoxFlag boolean, LockboxCode varchar, AutoApplyFlag boolean,
+  ClientCCID integer, GroupCCID integer, ClientTAID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT pc.PostingCodeID, pc.PostingCode::varchar, pc.LineItemDescription::varchar, pc.DescriptionOfUse::text, pc.ACHFlag, pc.DebitGLAcctID, pc.CreditGLAcctID,
+         pc.Type, pc.CostCenterID, pc.ClientID, pc.Precedence, pc.LockBoxFlag, pc.LockboxCode::varchar, pc.AutoApplyFlag,
+         c.ComplianceCostCenterID, 0, c.ComplianceTransactionAccountID
+  FROM Violations v JOIN Clients c ON c.ClientID = v.ClientID JOIN PostingCodes pc ON pc.PostingCodeID = c.CompliancePostingCodeID
+  WHERE v.ViolationID = $1
+$$;
+
+-- Vehicle.Save: "SaveVehicle" (@NewID out) adds or changes a vehicle of an account.
+CREATE OR REPLACE FUNCTION SaveVehicle(p_VehicleID integer, p_UnitAccountID integer, p_ContactID integer, p_NameOption integer, p_FamilyMemberID integer, p_PrimaryUserName varchar, p_Make varchar, p_Model varchar, p_Year integer, p_Color varchar, p_License varchar, p_State varchar, p_ParkingSpace varchar, p_Sticker varchar, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_VehicleID, 0) > 0 THEN
+    UPDATE Vehicles SET UnitAccountID = p_UnitAccountID, ContactID = p_ContactID, NameOption = p_NameOption, FamilyMemberID = p_FamilyMemberID, PrimaryUserName = p_PrimaryUserName, Make = p_Make, Model = p_Model, Year = p_Year, Color = p_Color, License = p_License, State = p_State, ParkingSpace = p_ParkingSpace, Sticker = p_Sticker WHERE VehicleID = p_VehicleID;
+    NewID := p_VehicleID;
+  ELSE
+    INSERT INTO Vehicles (UnitAccountID, ContactID, NameOption, FamilyMemberID, PrimaryUserName, Make, Model, Year, Color, License, State, ParkingSpace, Sticker)
+    VALUES (p_UnitAccountID, p_ContactID, p_NameOption, p_FamilyMemberID, p_PrimaryUserName, p_Make, p_Model, p_Year, p_Color, p_License, p_State, p_ParkingSpace, p_Sticker) RETURNING VehicleID INTO NewID;
+  END IF;
+END $$;
+
+-- ViolationAction, ProblemAction: "SaveActionPDocLink" (@RefType, @RefID, @ActionDate, @PDocID, @UserID) ties a
+-- printed letter to the action.
+CREATE OR REPLACE FUNCTION SaveActionPDocLink(p_RefType integer, p_RefID integer, p_ActionDate timestamp, p_PDocID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO ActionPDocLinks (RefType, RefID, ActionDate, PDocID) VALUES ($1, $2, $3, $4)
+$$;
+
+-- MutualPay, the AP partner: "SaveApPartnerProviderToken" (@PartnerProvider, @Token, @ExpirationDate).
+CREATE OR REPLACE FUNCTION SaveApPartnerProviderToken(p_PartnerProvider varchar, p_Token varchar, p_ExpirationDate timestamp) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM ApPartnerProviderTokens WHERE PartnerProvider = $1;
+  INSERT INTO ApPartnerProviderTokens (PartnerProvider, Token, ExpirationDate) VALUES ($1, $2, $3);
+$$;
+
+-- "GetApPartnerProviderToken" (@PartnerProvider) -> the provider's Token (ENCRYPT64 form) and its expiry.
+CREATE OR REPLACE FUNCTION GetApPartnerProviderToken(p_PartnerProvider varchar) RETURNS SETOF ApPartnerProviderTokens
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ApPartnerProviderTokens t WHERE t.PartnerProvider = $1
+$$;
+
+-- DelinquencyAction: "SaveDelinquencyActionLink" (@DelinquencyActionID, @DelinquencyID).
+CREATE OR REPLACE FUNCTION SaveDelinquencyActionLink(p_DelinquencyActionID integer, p_DelinquencyID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO LinkActionToDelinquency (DelinquencyActionID, DelinquencyID) VALUES ($1, $2) ON CONFLICT DO NOTHING
+$$;
+
+-- DelinquencyProcess: "SaveDelinquencyProcessOrder" (@DelinquencyProcessID, @ProcessOrder).
+CREATE OR REPLACE FUNCTION SaveDelinquencyProcessOrder(p_ProcessID integer, p_ProcessOrder integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE DelinquencyProcesses SET ProcessOrder = $2 WHERE ProcessID = $1
+$$;
+
+-- DelinquencyProcess: "EXEC SaveDelinquencyStageDisplayOrder <StageID>, <Order>, <UserID>".
+CREATE OR REPLACE FUNCTION SaveDelinquencyStageDisplayOrder(p_StageID integer, p_DisplayOrder integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE DelinquencyStages SET DisplayOrder = $2 WHERE StageID = $1
+$$;
+
+-- EmployeeAssignmentsToObject.Save: "EXEC SaveEmployeeAssignment <AssignmentType>, <RefType>, <RefID>, <ID>,
+-- <EmployeeID>, <UserID>" -> the assignment's ID (scalar); no employee (0) takes the assignment back.
+CREATE OR REPLACE FUNCTION SaveEmployeeAssignment(p_AssignmentType integer, p_RefType integer, p_RefID integer, p_ID integer, p_EmployeeID integer, p_UserID integer)
+RETURNS TABLE (AssignmentID integer)
+LANGUAGE plpgsql AS $$
+DECLARE v integer := coalesce(nullif(p_ID, 0), (SELECT a.AssignmentID FROM EmployeeAssignments a WHERE a.AssignmentType = p_AssignmentType AND a.RefType = p_RefType
+                                                 AND a.RefID = p_RefID AND NOT a.IsDeleted ORDER BY a.AssignmentID DESC LIMIT 1));
+BEGIN
+  IF v IS NOT NULL THEN
+    UPDATE EmployeeAssignments SET EmployeeID = coalesce(p_EmployeeID, 0), IsDeleted = coalesce(p_EmployeeID, 0) = 0 WHERE EmployeeAssignments.AssignmentID = v;
+  ELSIF coalesce(p_EmployeeID, 0) > 0 THEN
+    INSERT INTO EmployeeAssignments (AssignmentType, RefType, RefID, EmployeeID) VALUES (p_AssignmentType, p_RefType, p_RefID, p_EmployeeID) RETURNING EmployeeAssignments.AssignmentID INTO v;
+  END IF;
+  RETURN QUERY SELECT coalesce(v, 0);
+END $$;
+
+-- CaliberVersion.Save: "SaveVersion" (@VersionNumber, @VersionDate, @URL).
+CREATE OR REPLACE FUNCTION SaveVersion(p_VersionNumber varchar, p_VersionDate timestamp, p_URL varchar) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Versions SET VersionDate = $2, URL = $3 WHERE VersionNumber = $1;
+  INSERT INTO Versions (VersionNumber, VersionDate, URL) SELECT $1, $2, $3 WHERE NOT EXISTS (SELECT 1 FROM Versions v WHERE v.VersionNumber = $1);
+$$;
+
+-- Violation: "SaveViolationStatus" (@ViolationID, @Status, @UserID).
+CREATE OR REPLACE FUNCTION SaveViolationStatus(p_ViolationID integer, p_Status integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Violations SET Status = $2 WHERE ViolationID = $1
+$$;
+
+-- PassBadgeKey: "EXEC SavePassBadgeKeyType '<TypeName>'" -> the type's ID (scalar), added when new.
+CREATE OR REPLACE FUNCTION SavePassBadgeKeyType(p_TypeName varchar) RETURNS TABLE (TypeID integer)
+LANGUAGE plpgsql AS $$
+DECLARE v integer := (SELECT t.TypeID FROM PassBadgeKeyTypes t WHERE lower(t.TypeName) = lower(p_TypeName) LIMIT 1);
+BEGIN
+  IF v IS NULL THEN INSERT INTO PassBadgeKeyTypes (TypeName) VALUES (p_TypeName) RETURNING PassBadgeKeyTypes.TypeID INTO v; END IF;
+  RETURN QUERY SELECT v;
+END $$;
+
+-- MatterType: "EXEC SaveiColligoMatterType <iColligoMatterID>, '<MatterType>', <FirmID>" -> the matter type's ID (scalar).
+CREATE OR REPLACE FUNCTION SaveiColligoMatterType(p_iColligoMatterID integer, p_MatterType varchar, p_FirmID integer) RETURNS TABLE (MatterTypeID integer)
+LANGUAGE plpgsql AS $$
+DECLARE v integer := (SELECT t.MatterTypeID FROM iColligoMatterTypes t WHERE t.iColligoMatterID = p_iColligoMatterID AND t.FirmID = p_FirmID LIMIT 1);
+BEGIN
+  IF v IS NULL THEN
+    INSERT INTO iColligoMatterTypes (iColligoMatterID, MatterType, FirmID) VALUES (p_iColligoMatterID, p_MatterType, p_FirmID) RETURNING iColligoMatterTypes.MatterTypeID INTO v;
+  ELSE
+    UPDATE iColligoMatterTypes SET MatterType = p_MatterType WHERE iColligoMatterTypes.MatterTypeID = v;
+  END IF;
+  RETURN QUERY SELECT v;
+END $$;
+
+-- The firm settings: "EXEC SaveiColligoFirmStageSetting ?, ?, ?, ?, ?, ?" (ClientID, FirmID, StageID, MatterTypeID,
+-- Title, LongDescription) adds or replaces the client's setting for the stage.
+CREATE OR REPLACE FUNCTION SaveiColligoFirmStageSetting(p_ClientID integer, p_FirmID integer, p_StageID integer, p_MatterTypeID integer, p_Title text, p_LongDescription text)
+RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM iColligoFirmStageSettings WHERE ClientID = $1 AND StageID = $3;
+  INSERT INTO iColligoFirmStageSettings (ClientID, FirmID, StageID, MatterTypeID, Title, LongDescription) VALUES ($1, $2, $3, $4, $5, $6);
+$$;
+
+-- DocumentXXX, the letters: "UpdateDocumentTemplateID" (@DocumentID, @TemplateID).
+CREATE OR REPLACE FUNCTION UpdateDocumentTemplateID(p_DocumentID integer, p_TemplateID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Documents SET TemplateID = $2 WHERE DocumentID = $1
+$$;
+
+-- BankBatch.Delete: "EXEC DeleteBankBatch <ID>, <UserID>".
+CREATE OR REPLACE FUNCTION DeleteBankBatch(p_ID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM BankBatches WHERE BankBatchID = $1
+$$;
+
+-- ===== The remaining saves =====
+
+-- LockboxRecord: "SaveLockboxRecord" (@NewID out) adds or changes a row of LockboxRecords.
+CREATE OR REPLACE FUNCTION SaveLockboxRecord(p_RecordID integer, p_BatchID integer, p_BankBatchID integer, p_ParentID bigint, p_UnitAccountID integer, p_ItemAmount numeric, p_PostingDate timestamp, p_Description text, p_RefNumber varchar, p_PostingCodeID integer, p_ARTransactionID integer, p_Matched boolean, p_Posted boolean, p_DoNotProcess boolean, p_Source integer, p_ExtraData text, p_ExternalID bigint, p_BankPrimaryKey bigint, p_BankDataType integer, p_BankDataSource varchar, p_MatchType varchar, p_BankAccountNumber bigint, p_ErrorMessage text, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_RecordID, 0) > 0 THEN
+    UPDATE LockboxRecords SET BatchID = p_BatchID, BankBatchID = p_BankBatchID, ParentID = p_ParentID, UnitAccountID = p_UnitAccountID, ItemAmount = p_ItemAmount, PostingDate = p_PostingDate, Description = p_Description, RefNumber = p_RefNumber, PostingCodeID = p_PostingCodeID, ARTransactionID = p_ARTransactionID, Matched = p_Matched, Posted = p_Posted, DoNotProcess = p_DoNotProcess, Source = p_Source, ExtraData = p_ExtraData, ExternalID = p_ExternalID, BankPrimaryKey = p_BankPrimaryKey, BankDataType = p_BankDataType, BankDataSource = p_BankDataSource, MatchType = p_MatchType, BankAccountNumber = p_BankAccountNumber, ErrorMessage = p_ErrorMessage WHERE RecordID = p_RecordID;
+    NewID := p_RecordID;
+  ELSE
+    INSERT INTO LockboxRecords (BatchID, BankBatchID, ParentID, UnitAccountID, ItemAmount, PostingDate, Description, RefNumber, PostingCodeID, ARTransactionID, Matched, Posted, DoNotProcess, Source, ExtraData, ExternalID, BankPrimaryKey, BankDataType, BankDataSource, MatchType, BankAccountNumber, ErrorMessage)
+    VALUES (p_BatchID, p_BankBatchID, p_ParentID, p_UnitAccountID, p_ItemAmount, p_PostingDate, p_Description, p_RefNumber, p_PostingCodeID, p_ARTransactionID, p_Matched, p_Posted, p_DoNotProcess, p_Source, p_ExtraData, p_ExternalID, p_BankPrimaryKey, p_BankDataType, p_BankDataSource, p_MatchType, p_BankAccountNumber, p_ErrorMessage) RETURNING RecordID INTO NewID;
+  END IF;
+END $$;
+
+-- EmailAlertsXXX: "SaveEmailAlert" (@NewID out) adds or changes a row of EmailAlerts.
+CREATE OR REPLACE FUNCTION SaveEmailAlert(p_AlertID integer, p_Sender varchar, p_DisplayName varchar, p_ReplyTo varchar, p_Priority integer, p_ReturnReceipt boolean, p_Subject varchar, p_Body text, p_ToSuccess text, p_ToFailed text, p_SMTPServer varchar, p_AuthorName varchar, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_AlertID, 0) > 0 THEN
+    UPDATE EmailAlerts SET Sender = p_Sender, DisplayName = p_DisplayName, ReplyTo = p_ReplyTo, Priority = p_Priority, ReturnReceipt = p_ReturnReceipt, Subject = p_Subject, Body = p_Body, ToSuccess = p_ToSuccess, ToFailed = p_ToFailed, SMTPServer = p_SMTPServer, AuthorName = p_AuthorName WHERE AlertID = p_AlertID;
+    NewID := p_AlertID;
+  ELSE
+    INSERT INTO EmailAlerts (Sender, DisplayName, ReplyTo, Priority, ReturnReceipt, Subject, Body, ToSuccess, ToFailed, SMTPServer, AuthorName)
+    VALUES (p_Sender, p_DisplayName, p_ReplyTo, p_Priority, p_ReturnReceipt, p_Subject, p_Body, p_ToSuccess, p_ToFailed, p_SMTPServer, p_AuthorName) RETURNING AlertID INTO NewID;
+  END IF;
+END $$;
+
+-- CheckSetting: "SaveCheckSetting" (@NewID out) adds or changes a row of CheckSettings.
+CREATE OR REPLACE FUNCTION SaveCheckSetting(p_CheckSettingID integer, p_Name varchar, p_IsDefault boolean, p_Position integer, p_Dimensions integer, p_Logo boolean, p_ClientName boolean, p_Phone boolean, p_UpperSigLine boolean, p_LowerSigLine boolean, p_UpperSig boolean, p_LowerSig boolean, p_Center boolean, p_MICRAmount boolean, p_Memo boolean, p_Address boolean, p_ClientNameFontName varchar, p_ClientNameFontStyle integer, p_ClientPhoneFontName varchar, p_ClientPhoneFontStyle integer, p_ClientAddressFontName varchar, p_ClientAddressFontStyle integer, p_CheckNumberFontName varchar, p_CheckNumberFontStyle integer, p_DateFontName varchar, p_DateFontStyle integer, p_AddresseeFontName varchar, p_AddresseeFontStyle integer, p_AmountFontName varchar, p_AmountFontStyle integer, p_AmountTextFontName varchar, p_AmountTextFontStyle integer, p_MailingAddressFontName varchar, p_MailingAddressFontStyle integer, p_MemoFontName varchar, p_MemoFontStyle integer, p_PayeeUpperCase boolean, p_HeaderFontName varchar, p_HeaderFontStyle integer, p_RowsFontName varchar, p_RowsFontStyle integer, p_Headers text, p_Rows text, p_dy integer, p_UsePrePrintedCheckStock boolean, p_ReturnAddressLeft integer, p_ReturnAddressTop integer, p_UserID integer, p_AddresseeUpDown integer, p_AddresseeLeftRight integer, p_WrittenAmountUpDown integer, p_WrittenAmountLeftRight integer, p_VoidCheckAFter boolean, p_VoidCheckAfterText varchar, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_CheckSettingID, 0) > 0 THEN
+    UPDATE CheckSettings SET Name = p_Name, IsDefault = p_IsDefault, Position = p_Position, Dimensions = p_Dimensions, Logo = p_Logo, ClientName = p_ClientName, Phone = p_Phone, UpperSigLine = p_UpperSigLine, LowerSigLine = p_LowerSigLine, UpperSig = p_UpperSig, LowerSig = p_LowerSig, Center = p_Center, MICRAmount = p_MICRAmount, Memo = p_Memo, Address = p_Address, ClientNameFontName = p_ClientNameFontName, ClientNameFontStyle = p_ClientNameFontStyle, ClientPhoneFontName = p_ClientPhoneFontName, ClientPhoneFontStyle = p_ClientPhoneFontStyle, ClientAddressFontName = p_ClientAddressFontName, ClientAddressFontStyle = p_ClientAddressFontStyle, CheckNumberFontName = p_CheckNumberFontName, CheckNumberFontStyle = p_CheckNumberFontStyle, DateFontName = p_DateFontName, DateFontStyle = p_DateFontStyle, AddresseeFontName = p_AddresseeFontName, AddresseeFontStyle = p_AddresseeFontStyle, AmountFontName = p_AmountFontName, AmountFontStyle = p_AmountFontStyle, AmountTextFontName = p_AmountTextFontName, AmountTextFontStyle = p_AmountTextFontStyle, MailingAddressFontName = p_MailingAddressFontName, MailingAddressFontStyle = p_MailingAddressFontStyle, MemoFontName = p_MemoFontName, MemoFontStyle = p_MemoFontStyle, PayeeUpperCase = p_PayeeUpperCase, HeaderFontName = p_HeaderFontName, HeaderFontStyle = p_HeaderFontStyle, RowsFontName = p_RowsFontName, RowsFontStyle = p_RowsFontStyle, Headers = p_Headers, Rows = p_Rows, dy = p_dy, UsePrePrintedCheckStock = p_UsePrePrintedCheckStock, ReturnAddressLeft = p_ReturnAddressLeft, ReturnAddressTop = p_ReturnAddressTop, AddresseeUpDown = p_AddresseeUpDown, AddresseeLeftRight = p_AddresseeLeftRight, WrittenAmountUpDown = p_WrittenAmountUpDown, WrittenAmountLeftRight = p_WrittenAmountLeftRight, VoidCheckAFter = p_VoidCheckAFter, VoidCheckAfterText = p_VoidCheckAfterText WHERE CheckSettingID = p_CheckSettingID;
+    NewID := p_CheckSettingID;
+  ELSE
+    INSERT INTO CheckSettings (Name, IsDefault, Position, Dimensions, Logo, ClientName, Phone, UpperSigLine, LowerSigLine, UpperSig, LowerSig, Center, MICRAmount, Memo, Address, ClientNameFontName, ClientNameFontStyle, ClientPhoneFontName, ClientPhoneFontStyle, ClientAddressFontName, ClientAddressFontStyle, CheckNumberFontName, CheckNumberFontStyle, DateFontName, DateFontStyle, AddresseeFontName, AddresseeFontStyle, AmountFontName, AmountFontStyle, AmountTextFontName, AmountTextFontStyle, MailingAddressFontName, MailingAddressFontStyle, MemoFontName, MemoFontStyle, PayeeUpperCase, HeaderFontName, HeaderFontStyle, RowsFontName, RowsFontStyle, Headers, Rows, dy, UsePrePrintedCheckStock, ReturnAddressLeft, ReturnAddressTop, AddresseeUpDown, AddresseeLeftRight, WrittenAmountUpDown, WrittenAmountLeftRight, VoidCheckAFter, VoidCheckAfterText)
+    VALUES (p_Name, p_IsDefault, p_Position, p_Dimensions, p_Logo, p_ClientName, p_Phone, p_UpperSigLine, p_LowerSigLine, p_UpperSig, p_LowerSig, p_Center, p_MICRAmount, p_Memo, p_Address, p_ClientNameFontName, p_ClientNameFontStyle, p_ClientPhoneFontName, p_ClientPhoneFontStyle, p_ClientAddressFontName, p_ClientAddressFontStyle, p_CheckNumberFontName, p_CheckNumberFontStyle, p_DateFontName, p_DateFontStyle, p_AddresseeFontName, p_AddresseeFontStyle, p_AmountFontName, p_AmountFontStyle, p_AmountTextFontName, p_AmountTextFontStyle, p_MailingAddressFontName, p_MailingAddressFontStyle, p_MemoFontName, p_MemoFontStyle, p_PayeeUpperCase, p_HeaderFontName, p_HeaderFontStyle, p_RowsFontName, p_RowsFontStyle, p_Headers, p_Rows, p_dy, p_UsePrePrintedCheckStock, p_ReturnAddressLeft, p_ReturnAddressTop, p_AddresseeUpDown, p_AddresseeLeftRight, p_WrittenAmountUpDown, p_WrittenAmountLeftRight, p_VoidCheckAFter, p_VoidCheckAfterText) RETURNING CheckSettingID INTO NewID;
+  END IF;
+END $$;
+
+-- CFType: "SaveClientCustomField" (@NewID out) adds or changes a row of CFTypes.
+CREATE OR REPLACE FUNCTION SaveClientCustomField(p_ID integer, p_CFDisplayName text, p_CFTemplateCode varchar, p_CFDataType integer, p_CFSearchCategoryID integer, p_CFLinkID integer, p_ClientID integer, p_CFTargetRefTypeID integer, p_IsDeleted boolean, p_FSI boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_ID, 0) > 0 THEN
+    UPDATE CFTypes SET CFDisplayName = p_CFDisplayName, CFTemplateCode = p_CFTemplateCode, CFDataType = p_CFDataType, CFSearchCategoryID = p_CFSearchCategoryID, CFLinkID = p_CFLinkID, ClientID = p_ClientID, CFTargetRefTypeID = p_CFTargetRefTypeID, IsDeleted = p_IsDeleted, FSI = p_FSI WHERE ID = p_ID;
+    NewID := p_ID;
+  ELSE
+    INSERT INTO CFTypes (CFDisplayName, CFTemplateCode, CFDataType, CFSearchCategoryID, CFLinkID, ClientID, CFTargetRefTypeID, IsDeleted, FSI)
+    VALUES (p_CFDisplayName, p_CFTemplateCode, p_CFDataType, p_CFSearchCategoryID, p_CFLinkID, p_ClientID, p_CFTargetRefTypeID, p_IsDeleted, p_FSI) RETURNING ID INTO NewID;
+  END IF;
+END $$;
+
+-- DelinquencyFeeOverride: "SaveDelinquencyStageFeeOverride" (@NewID out) adds or changes a row of DelinquencyStageFeeOverrides
+-- (its Percentage flag kept as 1/0 in that table's numeric column).
+CREATE OR REPLACE FUNCTION SaveDelinquencyStageFeeOverride(p_OverrideID integer, p_ClientID integer, p_FeeID integer, p_Amount numeric, p_Percentage boolean, p_PercentageAmount numeric, p_Included boolean, p_IsDeleted boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_OverrideID, 0) > 0 THEN
+    UPDATE DelinquencyStageFeeOverrides SET ClientID = p_ClientID, FeeID = p_FeeID, Amount = p_Amount, Percentage = p_Percentage::integer, PercentageAmount = p_PercentageAmount, Included = p_Included, IsDeleted = p_IsDeleted WHERE OverrideID = p_OverrideID;
+    NewID := p_OverrideID;
+  ELSE
+    INSERT INTO DelinquencyStageFeeOverrides (ClientID, FeeID, Amount, Percentage, PercentageAmount, Included, IsDeleted)
+    VALUES (p_ClientID, p_FeeID, p_Amount, p_Percentage::integer, p_PercentageAmount, p_Included, p_IsDeleted) RETURNING OverrideID INTO NewID;
+  END IF;
+END $$;
+
+-- BillingRecord: "SaveBillingRecord" (@NewID out) adds or changes a row of BillingRecords.
+CREATE OR REPLACE FUNCTION SaveBillingRecord(p_BillingRecordID integer, p_ClientID integer, p_Name varchar, p_PostingCodeID integer, p_Description text, p_Amount numeric, p_CalcType integer, p_PostingDay integer, p_Frequency integer, p_StartDate timestamp, p_EndDate timestamp, p_ACH boolean, p_CostCenterID integer, p_BilledItemType integer, p_RecordNumber integer, p_AppendFrequency integer, p_AssetTypeID integer, p_TacctID integer, p_RegularAssessment boolean, p_SpecialAssessment boolean, p_Rounding integer, p_RentalBRType integer, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_BillingRecordID, 0) > 0 THEN
+    UPDATE BillingRecords SET ClientID = p_ClientID, Name = p_Name, PostingCodeID = p_PostingCodeID, Description = p_Description, Amount = p_Amount, CalcType = p_CalcType, PostingDay = p_PostingDay, Frequency = p_Frequency, StartDate = p_StartDate, EndDate = p_EndDate, ACH = p_ACH, CostCenterID = p_CostCenterID, BilledItemType = p_BilledItemType, RecordNumber = p_RecordNumber, AppendFrequency = p_AppendFrequency, AssetTypeID = p_AssetTypeID, TacctID = p_TacctID, RegularAssessment = p_RegularAssessment, SpecialAssessment = p_SpecialAssessment, Rounding = p_Rounding, RentalBRType = p_RentalBRType WHERE BillingRecordID = p_BillingRecordID;
+    NewID := p_BillingRecordID;
+  ELSE
+    INSERT INTO BillingRecords (ClientID, Name, PostingCodeID, Description, Amount, CalcType, PostingDay, Frequency, StartDate, EndDate, ACH, CostCenterID, BilledItemType, RecordNumber, AppendFrequency, AssetTypeID, TacctID, RegularAssessment, SpecialAssessment, Rounding, RentalBRType)
+    VALUES (p_ClientID, p_Name, p_PostingCodeID, p_Description, p_Amount, p_CalcType, p_PostingDay, p_Frequency, p_StartDate, p_EndDate, p_ACH, p_CostCenterID, p_BilledItemType, p_RecordNumber, p_AppendFrequency, p_AssetTypeID, p_TacctID, p_RegularAssessment, p_SpecialAssessment, p_Rounding, p_RentalBRType) RETURNING BillingRecordID INTO NewID;
+  END IF;
+END $$;
+
+-- MaintenanceCompanyInvoice: "SaveMaintenanceCompanyInvoice" (@NewID out) adds or changes a row of MaintenanceCompanyInvoices.
+CREATE OR REPLACE FUNCTION SaveMaintenanceCompanyInvoice(p_MCInvoiceID integer, p_ClientID integer, p_CaliberInvoiceID integer, p_ProblemID integer, p_InvoiceNumber varchar, p_InvoiceDate timestamp, p_Amount numeric, p_DueDate timestamp, p_Description text, p_EmployeeID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_MCInvoiceID, 0) > 0 THEN
+    UPDATE MaintenanceCompanyInvoices SET ClientID = p_ClientID, CaliberInvoiceID = p_CaliberInvoiceID, ProblemID = p_ProblemID, InvoiceNumber = p_InvoiceNumber, InvoiceDate = p_InvoiceDate, Amount = p_Amount, DueDate = p_DueDate, Description = p_Description, EmployeeID = p_EmployeeID WHERE MCInvoiceID = p_MCInvoiceID;
+    NewID := p_MCInvoiceID;
+  ELSE
+    INSERT INTO MaintenanceCompanyInvoices (ClientID, CaliberInvoiceID, ProblemID, InvoiceNumber, InvoiceDate, Amount, DueDate, Description, EmployeeID)
+    VALUES (p_ClientID, p_CaliberInvoiceID, p_ProblemID, p_InvoiceNumber, p_InvoiceDate, p_Amount, p_DueDate, p_Description, p_EmployeeID) RETURNING MCInvoiceID INTO NewID;
+  END IF;
+END $$;
+
+-- MaintenanceCompanyInvoiceLineItem: "SaveMaintenanceCompanyInvoiceLineItem" (@NewID out) adds or changes a row of MaintenanceCompanyInvoiceLineItems.
+CREATE OR REPLACE FUNCTION SaveMaintenanceCompanyInvoiceLineItem(p_MCLineItemID integer, p_MCInvoiceID integer, p_CaliberLineItemID integer, p_CategoryID integer, p_Code varchar, p_Amount numeric, p_AmountPer numeric, p_Quanity numeric, p_Description text, p_TaxAmount numeric, p_Type integer, p_EmployeeID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_MCLineItemID, 0) > 0 THEN
+    UPDATE MaintenanceCompanyInvoiceLineItems SET MCInvoiceID = p_MCInvoiceID, CaliberLineItemID = p_CaliberLineItemID, CategoryID = p_CategoryID, Code = p_Code, Amount = p_Amount, AmountPer = p_AmountPer, Quanity = p_Quanity, Description = p_Description, TaxAmount = p_TaxAmount, Type = p_Type, EmployeeID = p_EmployeeID WHERE MCLineItemID = p_MCLineItemID;
+    NewID := p_MCLineItemID;
+  ELSE
+    INSERT INTO MaintenanceCompanyInvoiceLineItems (MCInvoiceID, CaliberLineItemID, CategoryID, Code, Amount, AmountPer, Quanity, Description, TaxAmount, Type, EmployeeID)
+    VALUES (p_MCInvoiceID, p_CaliberLineItemID, p_CategoryID, p_Code, p_Amount, p_AmountPer, p_Quanity, p_Description, p_TaxAmount, p_Type, p_EmployeeID) RETURNING MCLineItemID INTO NewID;
+  END IF;
+END $$;
+
+-- TaxType: "SaveMaintenanceLocation" (@NewID out) adds or changes a row of MaintenanceLocations.
+CREATE OR REPLACE FUNCTION SaveMaintenanceLocation(p_MLocID integer, p_Location varchar, p_SalesTax numeric, p_EmployeeID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_MLocID, 0) > 0 THEN
+    UPDATE MaintenanceLocations SET Location = p_Location, SalesTax = p_SalesTax WHERE MLocID = p_MLocID;
+    NewID := p_MLocID;
+  ELSE
+    INSERT INTO MaintenanceLocations (Location, SalesTax)
+    VALUES (p_Location, p_SalesTax) RETURNING MLocID INTO NewID;
+  END IF;
+END $$;
+
+-- WebComm: "SaveWebComm" (@NewID out) adds or changes a row of WebComms.
+CREATE OR REPLACE FUNCTION SaveWebComm(p_WebCommID integer, p_ClientID integer, p_ItemType integer, p_LinkText text, p_SubjectLine text, p_Emails text, p_DisplayOrder integer, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_WebCommID, 0) > 0 THEN
+    UPDATE WebComms SET ClientID = p_ClientID, ItemType = p_ItemType, LinkText = p_LinkText, SubjectLine = p_SubjectLine, Emails = p_Emails, DisplayOrder = p_DisplayOrder WHERE WebCommID = p_WebCommID;
+    NewID := p_WebCommID;
+  ELSE
+    INSERT INTO WebComms (ClientID, ItemType, LinkText, SubjectLine, Emails, DisplayOrder)
+    VALUES (p_ClientID, p_ItemType, p_LinkText, p_SubjectLine, p_Emails, p_DisplayOrder) RETURNING WebCommID INTO NewID;
+  END IF;
+END $$;
+
+-- Division: "SaveDivision" (@NewID out) adds or changes a row of Divisions.
+CREATE OR REPLACE FUNCTION SaveDivision(p_DivisionID integer, p_Name varchar, p_ParentID integer, p_DivisionType integer, p_MainModule integer, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_DivisionID, 0) > 0 THEN
+    UPDATE Divisions SET Name = p_Name, ParentID = p_ParentID, DivisionType = p_DivisionType, MainModule = p_MainModule WHERE DivisionID = p_DivisionID;
+    NewID := p_DivisionID;
+  ELSE
+    INSERT INTO Divisions (Name, ParentID, DivisionType, MainModule)
+    VALUES (p_Name, p_ParentID, p_DivisionType, p_MainModule) RETURNING DivisionID INTO NewID;
+  END IF;
+END $$;
+
+-- BankBatch: "SaveBankBatch" (@NewID out) adds or changes a row of BankBatches.
+CREATE OR REPLACE FUNCTION SaveBankBatch(p_ID integer, p_BankBatchID integer, p_BatchDate timestamp, p_BankID integer, p_Success boolean, p_AttributeDataCount integer, p_TransactionCount integer, p_LockboxCheckCount integer, p_CheckCount integer, p_PaymentCount integer, p_StatementCount integer, p_LockboxSuccess boolean, p_TransactionSuccess boolean, p_StatementAlertSent boolean, p_Source integer, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE(p_ID, 0) > 0 THEN
+    UPDATE BankBatches SET BatchDate = p_BatchDate, BankID = p_BankID, Success = p_Success, AttributeDataCount = p_AttributeDataCount, TransactionCount = p_TransactionCount, LockboxCheckCount = p_LockboxCheckCount, CheckCount = p_CheckCount, PaymentCount = p_PaymentCount, StatementCount = p_StatementCount, LockboxSuccess = p_LockboxSuccess, TransactionSuccess = p_TransactionSuccess, StatementAlertSent = p_StatementAlertSent, Source = p_Source WHERE BankBatchID = p_ID;
+    NewID := p_ID;
+  ELSE
+    INSERT INTO BankBatches (BatchDate, BankID, Success, AttributeDataCount, TransactionCount, LockboxCheckCount, CheckCount, PaymentCount, StatementCount, LockboxSuccess, TransactionSuccess, StatementAlertSent, Source)
+    VALUES (p_BatchDate, p_BankID, p_Success, p_AttributeDataCount, p_TransactionCount, p_LockboxCheckCount, p_CheckCount, p_PaymentCount, p_StatementCount, p_LockboxSuccess, p_TransactionSuccess, p_StatementAlertSent, p_Source) RETURNING BankBatchID INTO NewID;
+  END IF;
+END $$;
+
+-- ===== Lockbox records, web links, deposit contributors, directory opt-outs =====
+
+-- CommonFunctions.GetLockboxRecord: "LoadLockboxRecordByRecordID" (@in_RecordID).
+CREATE OR REPLACE FUNCTION LoadLockboxRecordByRecordID(p_RecordID integer) RETURNS SETOF LockboxRecords
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM LockboxRecords r WHERE r.RecordID = $1
+$$;
+
+-- CommonFunctions: "LoadLockboxRecordByExternalID" (@in_ExternalID) -> the records the bank's ID names.
+CREATE OR REPLACE FUNCTION LoadLockboxRecordByExternalID(p_ExternalID integer) RETURNS SETOF LockboxRecords
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM LockboxRecords r WHERE r.ExternalID = $1 AND NOT r.IsDeleted ORDER BY r.RecordID
+$$;
+
+-- CommonFunctions: "LoadLockboxRecordByAllianceTransactionID" (@in_TransactionID) -> the record the bank's
+-- transaction key names.
+CREATE OR REPLACE FUNCTION LoadLockboxRecordByAllianceTransactionID(p_TransactionID integer) RETURNS SETOF LockboxRecords
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM LockboxRecords r WHERE r.BankPrimaryKey = $1 AND NOT r.IsDeleted ORDER BY r.RecordID
+$$;
+
+-- ClientWebSetting: "EXEC LoadWebComms <ClientID>, <UserType>" -> the client's web links for the user type.
+CREATE OR REPLACE FUNCTION LoadWebComms(p_ClientID integer, p_UserType integer) RETURNS SETOF WebComms
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM WebComms w WHERE w.ClientID = $1 AND w.ItemType = $2 AND NOT w.IsDeleted ORDER BY w.DisplayOrder, w.WebCommID
+$$;
+
+-- WebComm.SaveDisplayOrder: "SaveWebCommDO" (@WebCommID, @DisplayOrder).
+CREATE OR REPLACE FUNCTION SaveWebCommDO(p_WebCommID integer, p_DisplayOrder integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE WebComms SET DisplayOrder = $2 WHERE WebCommID = $1
+$$;
+
+-- DepositContributor.Save: "EXEC SaveDepositContributor <DCID>, <DepositID>, <EmployeeID>".
+CREATE OR REPLACE FUNCTION SaveDepositContributor(p_DCID integer, p_DepositID integer, p_EmployeeID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE DepositContributors SET DepositID = $2, EmployeeID = $3 WHERE DCID = $1 AND coalesce($1, 0) > 0;
+  INSERT INTO DepositContributors (DepositID, EmployeeID) SELECT $2, $3
+  WHERE coalesce($1, 0) <= 0 AND NOT EXISTS (SELECT 1 FROM DepositContributors d WHERE d.DepositID = $2 AND d.EmployeeID = $3);
+$$;
+
+-- DirectoryOptOutXXX.Delete: "DeleteDirectoryOptOut" (@ID, @RefType, @RefID, @ContactGroupID, @ColumnName,
+-- @OptOutEntirely; @NewID out) removes the opt-out.
+CREATE OR REPLACE FUNCTION DeleteDirectoryOptOut(p_ID integer, p_RefType integer, p_RefID integer, p_ContactGroupID integer, p_ColumnName varchar,
+  p_OptOutEntirely boolean, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE DirectoryOptOuts SET IsDeleted = true
+  WHERE (ID = p_ID AND coalesce(p_ID, 0) > 0)
+     OR (coalesce(p_ID, 0) <= 0 AND RefType = p_RefType AND RefID = p_RefID AND ContactGroupID = p_ContactGroupID AND coalesce(ColumnName, '') = coalesce(p_ColumnName, ''));
+  NewID := p_ID;
+END $$;
+
+-- CommonFunctions.SaveIntegrationPartner: "SaveIntegrationPartner" (@in_IntegrationPartnerID, @in_CompanyName, @in_BaseUrl,
+-- @in_ClientID, @in_ClientSecret, @in_Token; the secrets in ENCRYPT64 form) adds or changes a partner.
+CREATE OR REPLACE FUNCTION SaveIntegrationPartner(p_IntegrationPartnerID integer, p_CompanyName varchar, p_BaseUrl varchar, p_ClientID varchar,
+  p_ClientSecret varchar, p_Token varchar) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE IntegrationPartners SET CompanyName = p_CompanyName, BaseUrl = p_BaseUrl, ClientID = p_ClientID, ClientSecret = p_ClientSecret, Token = p_Token
+  WHERE IntegrationPartnerID = p_IntegrationPartnerID;
+  IF NOT FOUND THEN
+    INSERT INTO IntegrationPartners (CompanyName, BaseUrl, ClientID, ClientSecret, Token) VALUES (p_CompanyName, p_BaseUrl, p_ClientID, p_ClientSecret, p_Token);
+  END IF;
+END $$;
+
+-- CommonFunctions.GetIntegrationPartner: "LoadIntegrationPartner" (@in_IntegrationPartnerID, @in_OverrideType) -> the partner.
+CREATE OR REPLACE FUNCTION LoadIntegrationPartner(p_IntegrationPartnerID integer, p_OverrideType varchar) RETURNS TABLE (IntegrationPartnerID integer,
+  CompanyName varchar, BaseUrl varchar, ClientID varchar, ClientSecret varchar, Token varchar, Visibility varchar, AllowEditCredentials boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT p.IntegrationPartnerID, p.CompanyName::varchar, p.BaseUrl::varchar, p.ClientID::varchar, p.ClientSecret::varchar, p.Token::varchar,
+         p.Visibility::varchar,
+         p.AllowEditCredentials
+  FROM IntegrationPartners p WHERE p.IntegrationPartnerID = $1
+$$;
+
+-- Reconciliation: "EXEC GetCheckClearedDate <AccountID>, <CheckNumber>, <Amount>" -> the date the check cleared the
+-- bank (the reconciliation item that matches it), as text (scalar).
+CREATE OR REPLACE FUNCTION GetCheckClearedDate(p_AccountID integer, p_CheckNumber varchar, p_Amount numeric) RETURNS TABLE (ClearedDate text)
+LANGUAGE sql STABLE AS $$
+  SELECT to_char(max(r.ClearedDate), 'MM/DD/YYYY') FROM AutoRecItems r WHERE r.AccountID = $1 AND r.CheckNumber = $2 AND r.CheckAmount = $3 AND NOT r.IsDeleted
+$$;
+CREATE OR REPLACE FUNCTION GetCheckClearedDate(p_AccountID integer, p_CheckNumber integer, p_Amount numeric) RETURNS TABLE (ClearedDate text)
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM GetCheckClearedDate($1, $2::varchar, $3)
+$$;
+
+-- Lockbox: "EXEC GetELMENIAMgmtCoIDAssociationIDAndMemberID <ARTransactionID>" -> the bank's company ID, the
+-- association's code and the member's account number of the payment.
+CREATE OR REPLACE FUNCTION GetELMENIAMgmtCoIDAssociationIDAndMemberID(p_ARTransactionID integer) RETURNS TABLE (MgmtCoID varchar, AssociationID varchar, MemberID varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT b.ELMENIAMgmtCoID::varchar, c.ClientCode::varchar, ua.AccountNumber::varchar
+  FROM ARTransactions t JOIN Clients c ON c.ClientID = t.ClientID LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID
+  LEFT JOIN Accounts a ON a.AccountID = t.DebitAccountID LEFT JOIN Banks b ON b.BankID = a.BankID
+  WHERE t.ARTransactionID = $1
+$$;
+
+-- Lockbox: "EXEC GetELMENIADocument <ARTransactionID>, <DocumentType>" -> DocumentID of the payment's scanned items.
+CREATE OR REPLACE FUNCTION GetELMENIADocument(p_ARTransactionID integer, p_DocumentType integer) RETURNS TABLE (DocumentID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT d.DocumentID FROM Documents d WHERE d.ItemType = 21 AND d.ItemID = $1 AND d.DocType = $2 AND NOT d.IsDeleted ORDER BY d.DocumentID
+$$;
+
+-- RentalGroupUnitAccount: "EXEC LoadRentalGroupUnit <UnitAccountID>" -> the account with its owner's name, group and home.
+CREATE OR REPLACE FUNCTION LoadRentalGroupUnit(p_UnitAccountID integer) RETURNS TABLE (UnitAccountID integer, UnitID integer, GroupID integer, ClientID integer,
+  AccountNumber varchar, DisplayName varchar, GroupName varchar, RentalIdentifier varchar, UnitNumber varchar, Address1 varchar, RentalAmount numeric, RentalMinimum numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT ua.UnitAccountID, u.UnitID, ua.GroupID, ua.ClientID, ua.AccountNumber::varchar,
+         (SELECT ct.DisplayName::varchar FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID WHERE l.UnitAccountID = ua.UnitAccountID AND l.IsPrimary LIMIT 1),
+         (SELECT g.GroupName::varchar FROM Groups g WHERE g.GroupID = coalesce(ua.GroupID, u.GroupID)),
+         u.RentalIdentifier::varchar, u.UnitNumber::varchar, u.Address1::varchar, u.RentalAmount, u.RentalMinimum
+  FROM UnitAccounts ua LEFT JOIN Units u ON u.UnitID = ua.UnitID WHERE ua.UnitAccountID = $1
+$$;
+
+-- ARTransaction.ReverseEntry: "LoadRentalParentTransactions" (@ARTransaction) -> the entries split from the rental
+-- parent entry (SplitLinkID), with their cost center.
+CREATE OR REPLACE FUNCTION LoadRentalParentTransactions(p_ARTransactionID integer) RETURNS SETOF ARTransactionDetail
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ARTransactionDetail a WHERE a.SplitLinkID = $1 AND a.ARTransactionID <> $1 AND NOT a.IsDeleted ORDER BY a.ARTransactionID
+$$;
+
+-- ===== Rollbacks and billing items =====
+
+-- The posting forms, when a transaction fails part way: "EXEC RollbackARTransactions <TokenID>" flags deleted the AR
+-- entries written under the confirmation token (their GLTransactionID).
+CREATE OR REPLACE FUNCTION RollbackARTransactions(p_TokenID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE ARTransactions SET IsDeleted = true WHERE GLTransactionID = $1
+$$;
+
+-- "EXEC RollbackAppliedPaymentTransactions <TokenID>" flags deleted the payment applications written under the token.
+CREATE OR REPLACE FUNCTION RollbackAppliedPaymentTransactions(p_TokenID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE AppliedPayments SET IsDeleted = true WHERE GLTransactionID = $1
+$$;
+
+-- BillingRecord.SaveItems: "EXEC SaveBillingRecordItem <BillingRecordID>, <UnitID>, <UserID>" adds a home to the record.
+CREATE OR REPLACE FUNCTION SaveBillingRecordItem(p_BillingRecordID integer, p_UnitID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO BillingRecordItems (BillingRecordID, UnitID) SELECT $1, $2
+  WHERE NOT EXISTS (SELECT 1 FROM BillingRecordItems i WHERE i.BillingRecordID = $1 AND i.UnitID = $2)
+$$;
+
+-- BillingRecord.SaveItems: "EXEC ResetBillingRecordItemProcessing <BillingRecordID>, <UserID>" marks the record's
+-- homes to be billed again.
+CREATE OR REPLACE FUNCTION ResetBillingRecordItemProcessing(p_BillingRecordID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE BillingRecordItems SET Processed = false WHERE BillingRecordID = $1
+$$;
+
+-- ===== The mailing matrix defaults =====
+
+-- MailingMatrixDefault: "GetDefaultMailMatrix" -> each kind of correspondence with its default and enabled
+-- ways (bit masks) and whether mail is mandatory.
+CREATE OR REPLACE FUNCTION GetDefaultMailMatrix() RETURNS SETOF MailingMatrixDefaults
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM MailingMatrixDefaults m ORDER BY m.MailingMatrixID
+$$;
+
+-- MailingMatrixDefault.Save: "UpdateDefaultMailMatrix" (@MailingMatrixID, @DefaultBitMask, @EnabledBitMask, @ForceMail, @UserID).
+CREATE OR REPLACE FUNCTION UpdateDefaultMailMatrix(p_MailingMatrixID integer, p_DefaultBitMask integer, p_EnabledBitMask integer, p_ForceMail boolean, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE MailingMatrixDefaults SET DefaultBitMask = $2, EnabledBitMask = $3, MakeMailMandatory = CASE WHEN $4 THEN 1 ELSE 0 END WHERE MailingMatrixID = $1
+$$;
+
+-- MailMatrixDefaultByType: "GetContactMailMatrixDefaults" -> the defaults of each correspondence for each kind of contact.
+CREATE OR REPLACE FUNCTION GetContactMailMatrixDefaults() RETURNS SETOF ContactMailMatrixDefaults
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ContactMailMatrixDefaults d ORDER BY d.CorrespondenceTypeID, d.ContactType
+$$;
+
+-- MailMatrixDefaultByType.Save: "UpdateDefaultMailMatrixByType" (@ID, @CorrespondenceType, @ContactType, @DefaultBitMask, @UserID).
+CREATE OR REPLACE FUNCTION UpdateDefaultMailMatrixByType(p_ID integer, p_CorrespondenceType integer, p_ContactType integer, p_DefaultBitMask integer, p_UserID integer) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE ContactMailMatrixDefaults SET DefaultBitMask = p_DefaultBitMask
+  WHERE (ID = p_ID AND coalesce(p_ID, 0) > 0) OR (coalesce(p_ID, 0) <= 0 AND CorrespondenceTypeID = p_CorrespondenceType AND ContactType = p_ContactType);
+  IF NOT FOUND THEN
+    INSERT INTO ContactMailMatrixDefaults (CorrespondenceTypeID, ContactType, DefaultBitMask) VALUES (p_CorrespondenceType, p_ContactType, p_DefaultBitMask);
+  END IF;
+END $$;
+
+-- Template.Save: "EXEC SetMailingMatrixForMiscTemplate <InMailingMatrix>, <TemplateID>, @Name, <UserType>, <MailingMatrixID>, <UserID>" puts the
+-- template in the mailing matrix as a correspondence of its own (or takes it out).
+CREATE OR REPLACE FUNCTION SetMailingMatrixForMiscTemplate(p_InMailingMatrix integer, p_TemplateID integer, p_Name varchar, p_UserType integer,
+  p_MailingMatrixID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM MailingMatrixDefaults WHERE TemplateID = $2 AND $1 = 0;
+  UPDATE MailingMatrixDefaults SET Correspondence = $3 WHERE TemplateID = $2 AND $1 <> 0;
+  INSERT INTO MailingMatrixDefaults (Correspondence, TemplateID, UserType) SELECT $3, $2, $4
+  WHERE $1 <> 0 AND NOT EXISTS (SELECT 1 FROM MailingMatrixDefaults m WHERE m.TemplateID = $2);
+$$;
+
+-- ===== Violation stages =====
+
+-- The stages (with their letters and fines) of the notification process a violation item follows in a client:
+-- the client's override for the item, else the client's compliance process.
+DROP VIEW IF EXISTS NotificationStageDetail CASCADE;
+CREATE VIEW NotificationStageDetail AS
+  SELECT s.StageID, s.ProcessID, s.TemplateID, (SELECT t.Name FROM Templates t WHERE t.TemplateID = s.TemplateID) AS Name,
+         s.FollowUpDays, s.FineAmount::text AS FineAmount, s.AssessFine, s.DisplayOrder
+  FROM NotificationStages s WHERE NOT s.IsDeleted;
+
+-- Violation, frmMassViolation: "LoadStagesForViolationItem" (@ClientID, @KBItemID).
+CREATE OR REPLACE FUNCTION LoadStagesForViolationItem(p_ClientID integer, p_KBItemID integer) RETURNS SETOF NotificationStageDetail
+LANGUAGE sql STABLE AS $$
+  SELECT s.* FROM NotificationStageDetail s
+  WHERE s.ProcessID = coalesce((SELECT o.ProcessID FROM KBItemOverrides o WHERE o.ClientID = $1 AND o.KBItemID = $2 AND NOT o.IsDeleted AND coalesce(o.ProcessID, 0) > 0 LIMIT 1),
+                               (SELECT c.NPComplianceID FROM Clients c WHERE c.ClientID = $1))
+  ORDER BY s.DisplayOrder
+$$;
+
+-- Violation: "GetViolationNextActionStage" (@ViolationID) -> the stage after the one the violation's last action reached
+-- (the first stage when it has none).
+CREATE OR REPLACE FUNCTION GetViolationNextActionStage(p_ViolationID integer) RETURNS SETOF NotificationStageDetail
+LANGUAGE sql STABLE AS $$
+  SELECT s.* FROM Violations v, LoadStagesForViolationItem(v.ClientID, v.KBItemID) s
+  WHERE v.ViolationID = $1
+    AND s.DisplayOrder > coalesce((SELECT x.DisplayOrder FROM ViolationActions a JOIN NotificationStages x ON x.StageID = a.StageID
+                                   WHERE a.ViolationID = $1 AND NOT a.IsDeleted ORDER BY a.ActionDate DESC, a.VActionID DESC LIMIT 1), -1)
+  ORDER BY s.DisplayOrder LIMIT 1
+$$;
+
+-- Violation: "GetViolationNextActionIDAndFine" (@ViolationID) -> NextStageID, NextFineAmount.
+CREATE OR REPLACE FUNCTION GetViolationNextActionIDAndFine(p_ViolationID integer) RETURNS TABLE (NextStageID integer, NextFineAmount text)
+LANGUAGE sql STABLE AS $$
+  SELECT s.StageID, s.FineAmount FROM GetViolationNextActionStage($1) s
+$$;
+
+-- ===== Web document folders =====
+
+-- frmSelectClientWebDocumentFolder: "EXEC CaliberWeb_LoadDocNodes <ClientID>" -> the web site's document folders as
+-- the client shows them (its own order and showing); with 0, the folders as every client starts with them.
+CREATE OR REPLACE FUNCTION CaliberWeb_LoadDocNodes(p_ClientID integer) RETURNS TABLE (CategoryID integer, ParentID integer, CategoryName varchar,
+  CategoryType integer, DisplayOrder integer, Show boolean, AuthType integer)
+LANGUAGE sql STABLE AS $$
+  SELECT h.CategoryID, h.ParentID, h.CategoryName::varchar, h.CategoryType, e.DisplayOrder, e.Show, e.AuthType
+  FROM CaliberWebHierarchy_ClientExceptions e JOIN CaliberWebHierarchy h ON h.CategoryID = e.CategoryID
+  WHERE $1 <> 0 AND e.ClientID = $1
+  UNION ALL
+  SELECT h.CategoryID, h.ParentID, h.CategoryName::varchar, h.CategoryType, h.DisplayOrder, h.Show, h.AuthType
+  FROM CaliberWebHierarchy h WHERE $1 = 0
+  ORDER BY 5, 1
+$$;
+
+-- CommonFunctions.GetWebDocFolder: "EXEC GetWebDocFolderHierarchyByCategoryID <CategoryID>" -> the folder's path
+-- (Folder, its names from the top joined by '\') and CategoryID.
+CREATE OR REPLACE FUNCTION GetWebDocFolderHierarchyByCategoryID(p_CategoryID integer) RETURNS TABLE (Folder text, CategoryID integer)
+LANGUAGE sql STABLE AS $$
+  WITH RECURSIVE up(CategoryID, ParentID, Path, Depth) AS (
+    SELECT h.CategoryID, h.ParentID, h.CategoryName::text, 0 FROM CaliberWebHierarchy h WHERE h.CategoryID = $1
+    UNION ALL
+    SELECT p.CategoryID, p.ParentID, p.CategoryName || '\' || up.Path, up.Depth + 1 FROM CaliberWebHierarchy p JOIN up ON p.CategoryID = up.ParentID WHERE up.Depth < 50)
+  SELECT u.Path, $1 FROM up u ORDER BY u.Depth DESC LIMIT 1
+$$;
+
+-- CommonFunctions.GetWebDocFolder: "EXEC GetWebDocFolderHierarchy <DocumentID>, <ClientID>" -> the path of the folder the
+-- web document is filed in.
+CREATE OR REPLACE FUNCTION GetWebDocFolderHierarchy(p_DocumentID integer, p_ClientID integer) RETURNS TABLE (Folder text, CategoryID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT f.Folder, f.CategoryID FROM Documents d, GetWebDocFolderHierarchyByCategoryID(d.WebCategoryID) f WHERE d.DocumentID = $1
+$$;
+
+-- ClientWebSetting.LoadDocs: "EXEC LoadWebDocs <ClientID>, <UserType>" -> the client's documents shown on the web
+-- site (filed in a web folder).
+CREATE OR REPLACE FUNCTION LoadWebDocs(p_ClientID integer, p_UserType integer) RETURNS SETOF Documents
+LANGUAGE sql STABLE AS $$
+  SELECT d.* FROM Documents d WHERE d.ItemType = 1 AND d.ItemID = $1 AND d.DisplayOnWeb AND NOT d.IsDeleted ORDER BY d.DisplayOrder, d.DocumentID
+$$;
+
+-- ===== Billing record lines =====
+
+-- The charge line each home of a billing record gets: the home's current account, owner and the record's
+-- posting code, cost center and transaction account (what BillingTransactionRecord reads).
+CREATE OR REPLACE FUNCTION LoadBillingRecordTransactionItems(p_BillingRecordID integer, p_BilledItemType integer, p_TAcctID integer, p_PostingDate timestamp,
+  p_PostingCodeID integer, p_Amount numeric, p_ClientID integer) RETURNS TABLE (SourceID integer, UnitID integer, UnitAccountID integer, UnitAccountNumber varchar,
+  UnitNumber varchar, LotNumber integer, UnitAddress varchar, OwnerID integer, OwnerName varchar, ClientID integer, ClientName varchar, ClientCode varchar,
+  GroupName varchar, GroupCode varchar, BillingRecordName varchar, BillingRecordDescription text, LineItemDescription varchar, Amount numeric,
+  PostingDate timestamp, RefNumber varchar, TAcctID integer, TAcctName varchar, CostCenterID integer, CostCenter varchar, PCCostCenterID integer,
+  PCCostCenter varchar, ARBasis integer, HOld boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT br.BillingRecordID, u.UnitID, ua.UnitAccountID, ua.AccountNumber::varchar, u.UnitNumber::varchar, u.LotNumber, u.Address1::varchar,
+         ct.ContactID, ct.DisplayName::varchar, c.ClientID, c.ClientName::varchar, c.ClientCode::varchar, g.GroupName::varchar, g.GroupCode::varchar,
+         br.Name::varchar, br.Description::text, pc.LineItemDescription::varchar, coalesce($6, br.Amount), $4, NULL::varchar,
+         coalesce(nullif($3, 0), br.TacctID), (SELECT t.TAcctName::varchar FROM TransactionAccounts t WHERE t.TAcctID = coalesce(nullif($3, 0), br.TacctID)),
+         br.CostCenterID, (SELECT cc.CostCenterName::varchar FROM CostCenters cc WHERE cc.CostCenterID = br.CostCenterID),
+         pc.CostCenterID, (SELECT cc.CostCenterName::varchar FROM CostCenters cc WHERE cc.CostCenterID = pc.CostCenterID),
+         c.ARBasis, ua.Hold
+  FROM BillingRecords br JOIN BillingRecordItems i ON i.BillingRecordID = br.BillingRecordID
+  JOIN Units u ON u.UnitID = i.UnitID AND NOT u.IsDeleted
+  JOIN Clients c ON c.ClientID = u.ClientID
+  LEFT JOIN Groups g ON g.GroupID = u.GroupID
+  LEFT JOIN UnitAccounts ua ON ua.UnitID = u.UnitID AND ua.IsCurrent AND NOT ua.IsDeleted
+  LEFT JOIN LinkContactToUnitAccount l ON l.UnitAccountID = ua.UnitAccountID AND l.IsPrimary
+  LEFT JOIN Contacts ct ON ct.ContactID = l.ContactID
+  LEFT JOIN PostingCodes pc ON pc.PostingCodeID = coalesce(nullif($5, 0), br.PostingCodeID)
+  WHERE br.BillingRecordID = $1
+  ORDER BY u.UnitNumber, u.UnitID
+$$;
+
+-- BillingRecordShort: "EXEC LoadBillingRecordTransactionItemsShort <BillingRecordID>, <BilledItemType>, <TAcctID>, <Amount>".
+CREATE OR REPLACE FUNCTION LoadBillingRecordTransactionItemsShort(p_BillingRecordID integer, p_BilledItemType integer, p_TAcctID integer, p_Amount numeric)
+RETURNS TABLE (SourceID integer, UnitID integer, UnitAccountID integer, UnitAccountNumber varchar,
+  UnitNumber varchar, LotNumber integer, UnitAddress varchar, OwnerID integer, OwnerName varchar, ClientID integer, ClientName varchar, ClientCode varchar,
+  GroupName varchar, GroupCode varchar, BillingRecordName varchar, BillingRecordDescription text, LineItemDescription varchar, Amount numeric,
+  PostingDate timestamp, RefNumber varchar, TAcctID integer, TAcctName varchar, CostCenterID integer, CostCenter varchar, PCCostCenterID integer,
+  PCCostCenter varchar, ARBasis integer, HOld boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM LoadBillingRecordTransactionItems($1, $2, $3, NULL, 0, $4, 0)
+$$;
+
+-- BillingRecord: "EXEC LoadUnitBillingRecordItemFields <ClientID>" -> each home's billing values.
+CREATE OR REPLACE FUNCTION LoadUnitBillingRecordItemFields(p_ClientID integer) RETURNS TABLE (UnitID integer, BillableSQFT integer, BillingValue numeric,
+  PercentOwnership numeric, PercentOther numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT u.UnitID, u.BillableSQFT, u.BillingValue, u.PercentOwnership, u.PercentOther FROM Units u WHERE u.ClientID = $1 AND NOT u.IsDeleted ORDER BY u.UnitID
+$$;
+
+-- CommonFunctions.IsBankUnion: "EXEC IsBankUnion <AccountID>" -> true when the account's bank is integrated as
+-- AdvancedIntegrationBanks.UnionBank (4) (scalar).
+CREATE OR REPLACE FUNCTION IsBankUnion(p_AccountID integer) RETURNS TABLE (IsUnion boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce((SELECT b.UseAdvancedIntegration = 4 FROM Accounts a JOIN Banks b ON b.BankID = a.BankID WHERE a.AccountID = $1), false)
+$$;

@@ -11,31 +11,42 @@ DECLARE f regprocedure;
 BEGIN
   FOR f IN SELECT p.oid::regprocedure FROM pg_proc p JOIN pg_namespace n ON n.oid = p.pronamespace
            WHERE n.nspname = current_schema() AND p.proname = ANY (ARRAY[
-             'checkachbatchpost', 'checkallowdepositreopen', 'cleanupsinglestepdelinquencies', 'clearachbatch', 'clearpositivepayfile', 'commitachbatch',
-             'createnewdepositregister', 'createpospayfile', 'deleteachdefinition', 'deletedefaultimportdefinitions', 'deleteinterestrunprocess', 'diag_fixoverapplicationsbyclient',
-             'getachopenbalancesbyclient', 'getachopenbalancesforprocessbyartransactionids', 'getallclientdelinquencystatuses', 'getalldelinquencyletterrecipients', 'getaraccountingbasisforclient', 'getbankdetailsfromlockboxcode',
-             'getbatchreport', 'getclientimportdetail', 'getcorrectpostingdateforcharge', 'getcountnotificationprocesses', 'getcurrentmostadvanceddelstageid', 'getdataforrentalownertransactions',
-             'getdefaultimportdefinitions', 'getdeleteddeposititems', 'getdelinquencyitemcharges', 'getisvalidlockboxbank', 'getlatefeeexceptionsbyclient', 'getlinkedpostingcodesbyip',
-             'getlinkedpostingcodesbylfp', 'getmanualreasonid', 'getnextbatchid', 'getnextsplitlinkid', 'getonetimeachclientsperbank', 'getopendepositid2',
-             'getpositivepayfilecolumnsbyoutputtype', 'getpositivepayfileconfigbyoutputtype', 'getpositivepayfileconfigcolumnvaluereplacements', 'getunitaccountitemstoaddtodeposit', 'getvalidationbillingrecords', 'getvalidationfrequency',
-             'getvalidationpostingcodes', 'getvalidationpostingcodesbybank', 'loadachbatchitems', 'loadachdefinitions', 'loadallclientdelinquencyoverrides', 'loadallclientdelinquencyprocessess',
-             'loadalldelinquencystagefeeoverrides', 'loadalldelinquencystages', 'loadappliedpaymentsforopencharges', 'loadapplypaymentspostingcodes', 'loadartransactionsforexistingdelinquency', 'loadclientachdefinitions',
-             'loadclientachtransactionaccounts', 'loadclientcollectionpolicy', 'loadclientdelinquencyprocessess', 'loadclientdelinquencysettings', 'loadclientprocessoverrides', 'loadclientvalidationtransactionaccounts',
-             'loaddelinquencies', 'loaddelinquenciesunitaccount', 'loaddelinquency', 'loaddelinquencyactions', 'loaddelinquencyclientfeetypesettings', 'loaddelinquencyclients',
-             'loaddelinquencyclientsettings', 'loaddelinquencyfeetypes', 'loaddelinquencyopenprocessesbyclient', 'loaddelinquencypastpostings', 'loaddelinquencyprintbatches', 'loaddelinquencyprintbatchitems',
-             'loaddelinquencyprocessestoclosebyclient', 'loaddelinquencystage', 'loaddelinquencystagefeeoverrides', 'loaddelinquencystagemanualstatus', 'loaddelinquencysummarychargesmultiple', 'loaddelinquencysummarydocuments',
-             'loaddelinquencysummarynotes', 'loaddelinquencyvendors', 'loaddepositentrybatch', 'loaddeposits', 'loaddepositslipinfo', 'loaddepositslipsettings',
-             'loadgrouplockboxcodes', 'loadinterestprocess', 'loadinterestprocesses', 'loadlastpaymentdatabyclientbytacct', 'loadlatefeeexceptions', 'loadlinkedruninterestprocesses',
-             'loadlockboxverificationdatabyclient', 'loadlockboxverificationdatabyclient_priorownerswithbalanceonly', 'loadmanualreasons', 'loadnonstandardachsettings', 'loadopenbalancesbyclienttodate', 'loadopenchargesbyclientwithappliedinteresttodate',
-             'loadopenchargesbyunitaccount', 'loadopendelinquencychargesbyclientandpc', 'loadopendelinquencychargesbyclientshort', 'loadopendelinquencychargesbyunitaccount', 'loadopendepositsformultiple', 'loadpaymentsforpositivepayoutput',
-             'loadpendingachbatches', 'loadpendingachpaymentbatches', 'loadpostinginfobyacctnumandlockboxcode', 'loadprimarypaymentpostingcodeforclient', 'loadrentalgrouprentpostingcodes', 'loadrentalgrouprentpostingcodesbyclient',
-             'loadunappliedpayments', 'loadunitaccountautoapplydebits', 'loadunitaccountautoapplydebitsbyclient', 'loadunitaccountautoapplydebitsbyunitaccount', 'loadunitaccountpayments', 'loadunitaccountpaymentsbyclient',
-             'loadunitaccountpaymentsbyclientbyartid', 'migratedeposititem', 'payments_ach_batches', 'payments_delinquency_rows', 'payments_deposit_rows', 'payments_lockbox_codes',
-             'payments_open_charges', 'payments_open_debits', 'payments_open_deposits', 'payments_open_items', 'payments_open_payments', 'payments_owner_name',
-             'payments_unitaccount_by_number', 'payments_validation_rows', 'postappliedinterestentry', 'reloaddelinquency', 'reloaddelinquencysummary', 'reopendeposititem',
-             'report_securitydeposits', 'reports_depositlisting', 'saveclientcollectionpolicy', 'savedefaultimportdefinition', 'savedelinquency', 'savedelinquencyprintbatch',
-             'savedelinquencyprintbatchitem', 'saveinterestprocess', 'saveinterestrunprocess', 'savelatefeeprocess', 'savemanualprocessreason', 'savepospayitem',
-             'sched_quavenopositivepay', 'setdelinquencywebaccessbyunitaccount', 'setquavenopospay', 'superadvancedelinquency', 'unitaccountachcount', 'updatestagedisplayorder']) LOOP
+             'abi_getelmeniabankidsfromlockboxcode', 'abi_getlockboxextradatabyassociation', 'abi_getlockboxrecordposted', 'abi_loadlockboxrecordsbybankbatchid', 'abi_loadtransactionaccounts', 'auto_islockboxrecordposted',
+             'auto_isthisbankbatchsuccessful', 'auto_updatebbtransactions', 'autorecitemexists', 'checkachbatchpost', 'checkallowdepositreopen', 'cleanupsinglestepdelinquencies',
+             'clearachbatch', 'clearpositivepayfile', 'commitachbatch', 'cpg_getlockboxcodeforclientid', 'cpg_getownersfromclientid', 'cpg_getpendingtransactions',
+             'cpg_getunpostedtransactions', 'cpg_postgatewaytransaction', 'cpg_updatetransaction', 'createnewdepositregister', 'createpospayfile', 'dat_getbbidsforlockboxreports',
+             'dat_loadbbdataforreport', 'dat_validatebblockboxreports', 'deleteachdefinition', 'deletedefaultimportdefinitions', 'deleteinterestrunprocess', 'diag_fixoverapplicationsbyclient',
+             'elmenia_commititems', 'elmenia_gettpaccounts', 'elmenia_gettpitems', 'elmenia_savenightlytransaction', 'getachopenbalancesbyclient', 'getachopenbalancesforprocessbyartransactionids',
+             'getallclientdelinquencystatuses', 'getalldelinquencyletterrecipients', 'getaraccountingbasisforclient', 'getautofineviolations', 'getbankdetailsfromlockboxcode', 'getbatchreport',
+             'getclientimportdetail', 'getcorrectpostingdateforcharge', 'getcountnotificationprocesses', 'getcouponqueueobjects', 'getcurrentmostadvanceddelstageid', 'getdataforrentalownertransactions',
+             'getdefaultimportdefinitions', 'getdeleteddeposititems', 'getdelinquencyitemcharges', 'getintegratedbanks', 'getisvalidlockboxbank', 'getlastlockboxrundateforbank',
+             'getlatefeeexceptionsbyclient', 'getlinkedpostingcodesbyip', 'getlinkedpostingcodesbylfp', 'getmanualreasonid', 'getnextbatchid', 'getnextsplitlinkid',
+             'getonetimeachclientsperbank', 'getopendepositid2', 'getpositivepayfilecolumnsbyoutputtype', 'getpositivepayfileconfigbyoutputtype', 'getpositivepayfileconfigcolumnvaluereplacements', 'getstatementdetailsbytacct',
+             'gettotalbrsfunitcount', 'gettotalbrunitcount', 'getunitaccountitemstoaddtodeposit', 'getvalidationbillingrecords', 'getvalidationfrequency', 'getvalidationpostingcodes',
+             'getvalidationpostingcodesbybank', 'isunitaccountonhold', 'lasttenbankbatchdatesbybank', 'loadachbatchitems', 'loadachdefinitions', 'loadallaccountsplusincome',
+             'loadallclientdelinquencyoverrides', 'loadallclientdelinquencyprocessess', 'loadallclienttransactionaccounts', 'loadalldelinquencystagefeeoverrides', 'loadalldelinquencystages', 'loadalldocuments',
+             'loadallownernamepossibilities', 'loadallstatements', 'loadallunitaccountcontactsfromclientid', 'loadallunitaccountsfromclientid', 'loadappliedpaymentsforopencharges', 'loadapplypaymentspostingcodes',
+             'loadartransactionsforexistingdelinquency', 'loadbankbatch', 'loadclientachdefinitions', 'loadclientachtransactionaccounts', 'loadclientcollectionpolicy', 'loadclientcoupondata',
+             'loadclientcoupontotal', 'loadclientdelinquencyprocessess', 'loadclientdelinquencysettings', 'loadclientprocessoverrides', 'loadclientqueuecoupondata', 'loadclientsshort',
+             'loadclientvalidationtransactionaccounts', 'loaddelinquencies', 'loaddelinquenciesunitaccount', 'loaddelinquency', 'loaddelinquencyactions', 'loaddelinquencyclientfeetypesettings',
+             'loaddelinquencyclients', 'loaddelinquencyclientsettings', 'loaddelinquencyfeetypes', 'loaddelinquencyopenprocessesbyclient', 'loaddelinquencypastpostings', 'loaddelinquencyprintbatches',
+             'loaddelinquencyprintbatchitems', 'loaddelinquencyprocessestoclosebyclient', 'loaddelinquencystage', 'loaddelinquencystagefeeoverrides', 'loaddelinquencystagemanualstatus', 'loaddelinquencysummarychargesmultiple',
+             'loaddelinquencysummarydocuments', 'loaddelinquencysummarynotes', 'loaddelinquencyvendors', 'loaddepositentrybatch', 'loaddeposits', 'loaddepositslipinfo',
+             'loaddepositslipsettings', 'loadgltransactiondetail', 'loadgrouplockboxcodes', 'loadinterestprocess', 'loadinterestprocesses', 'loadlastpaymentdatabyclientbytacct',
+             'loadlatefeeexceptions', 'loadlinkedruninterestprocesses', 'loadlockboxcodesforintegratedbank', 'loadlockboxrecord', 'loadlockboxrecordsbybankbatchid', 'loadlockboxreports',
+             'loadlockboxverificationdatabyclient', 'loadlockboxverificationdatabyclient_priorownerswithbalanceonly', 'loadmanualreasons', 'loadnewownercoupondata', 'loadnonstandardachsettings', 'loadopenbalancesbyclienttodate',
+             'loadopenchargesbyclientwithappliedinteresttodate', 'loadopenchargesbyunitaccount', 'loadopendelinquencychargesbyclientandpc', 'loadopendelinquencychargesbyclientshort', 'loadopendelinquencychargesbyunitaccount', 'loadopendepositsformultiple',
+             'loadpaymentsforpositivepayoutput', 'loadpendingachbatches', 'loadpendingachpaymentbatches', 'loadpostinginfobyacctnumandlockboxcode', 'loadprimarypaymentpostingcodeforclient', 'loadrentalgrouprentpostingcodes',
+             'loadrentalgrouprentpostingcodesbyclient', 'loadshallowclients', 'loadtransaction_client', 'loadunappliedpayments', 'loadunitaccountautoapplydebits', 'loadunitaccountautoapplydebitsbyclient',
+             'loadunitaccountautoapplydebitsbyunitaccount', 'loadunitaccountpayments', 'loadunitaccountpaymentsbyclient', 'loadunitaccountpaymentsbyclientbyartid', 'loadunitcustomfields', 'loadunittransactionaccountdetailsfromgl',
+             'loadunprocessedlockboxbankbatchesbybankid', 'migratedeposititem', 'mp_getpayments', 'mp_updatepayment', 'payments_ach_batches', 'payments_coupon_rows',
+             'payments_delinquency_rows', 'payments_deposit_rows', 'payments_lockbox_codes', 'payments_lockbox_rows', 'payments_open_charges', 'payments_open_debits',
+             'payments_open_deposits', 'payments_open_items', 'payments_open_payments', 'payments_owner_name', 'payments_unitaccount_by_number', 'payments_validation_rows',
+             'postappliedinterestentry', 'reloaddelinquency', 'reloaddelinquencysummary', 'reopendeposititem', 'report_securitydeposits', 'reports_depositlisting',
+             'rollbackgltransactions', 'saveclientcollectionpolicy', 'savedefaultimportdefinition', 'savedelinquency', 'savedelinquencyprintbatch', 'savedelinquencyprintbatchitem',
+             'saveinterestprocess', 'saveinterestrunprocess', 'savelatefeeprocess', 'savemanualprocessreason', 'savepospayitem', 'savequeuedcoupon',
+             'sched_quavenopositivepay', 'setdelinquencywebaccessbyunitaccount', 'setquavenopospay', 'superadvancedelinquency', 'unitaccountachcount', 'updatestagedisplayorder',
+             'writecustomfielddata', 'writetolockboxdocumentstable']) LOOP
     EXECUTE 'DROP FUNCTION ' || f || ' CASCADE';
   END LOOP;
 END $$;
@@ -578,7 +589,9 @@ DECLARE r record; ap record; excess numeric(19,4);
 BEGIN
   FOR r IN SELECT o.ARTransactionID, o.Amount, o.OpenAmount FROM payments_open_items() o
            WHERE o.ClientID = p_clientid AND ((o.Amount > 0 AND o.OpenAmount < 0) OR (o.Amount < 0 AND o.OpenAmount > 0)) LOOP
-    excess := abs(r.OpenAmount);
+    SELECT abs(o.OpenAmount) INTO excess FROM payments_open_items() o
+    WHERE o.ARTransactionID = r.ARTransactionID AND ((o.Amount > 0 AND o.OpenAmount < 0) OR (o.Amount < 0 AND o.OpenAmount > 0));
+    CONTINUE WHEN excess IS NULL;
     FOR ap IN SELECT x.ID, x.Amount FROM AppliedPayments x WHERE NOT COALESCE(x.IsDeleted, false) AND x.Amount > 0
                 AND ((r.Amount > 0 AND x.ARTransChargeID = r.ARTransactionID) OR (r.Amount < 0 AND x.ARTransPaymentID = r.ARTransactionID))
               ORDER BY x.PostingDate DESC, x.ID DESC LOOP
@@ -610,16 +623,16 @@ CREATE OR REPLACE FUNCTION LoadACHDefinitions(p_unitaccountid integer)
 RETURNS TABLE (ACHDefinitionID integer, UnitAccountID integer, Name varchar, ContactID integer, AccountType integer, RoutingNumber varchar, AccountNumber varchar,
                IsActive boolean, BankName varchar, IsApiUser boolean, UserName varchar, CreatedBy integer)
 LANGUAGE sql AS $$
-  SELECT d.ACHDefID, d.UnitAccountID, COALESCE(d.Name, d.NameOnAccount), d.ContactID, d.AccountType, d.RoutingNumber, d.AccountNumber, COALESCE(d.IsActive, true),
+  SELECT d.ACHDefinitionID, d.UnitAccountID, d.Name, d.ContactID, d.AccountType, d.RoutingNumber, d.AccountNumber, COALESCE(d.IsActive, true),
          d.BankName, COALESCE(d.IsApiUser, false), d.UserName, d.CreatedBy
-  FROM ACHDefinitions d WHERE d.UnitAccountID = p_unitaccountid AND NOT COALESCE(d.IsDeleted, false) ORDER BY 3, d.ACHDefID;
+  FROM ACHDefinitions d WHERE d.UnitAccountID = p_unitaccountid AND NOT COALESCE(d.IsDeleted, false) ORDER BY d.Name, d.ACHDefinitionID;
 $$;
 
 -- frmACHDefinitions (Delete): the definition and its payment plans leave the lists.
 CREATE OR REPLACE FUNCTION DeleteACHDefinition(p_achdefinitionid integer, p_userid integer)
 RETURNS void LANGUAGE sql AS $$
-  UPDATE ACHPaymentPlans SET IsDeleted = true, IsActive = false WHERE ACHDefID = p_achdefinitionid;
-  UPDATE ACHDefinitions SET IsDeleted = true, IsActive = false, LastModified = LOCALTIMESTAMP, ModifiedBy = p_userid WHERE ACHDefID = p_achdefinitionid;
+  UPDATE ACHPaymentPlans SET IsDeleted = true, IsActive = false WHERE ACHDefinitionID = p_achdefinitionid;
+  UPDATE ACHDefinitions SET IsDeleted = true, IsActive = false, LastModified = LOCALTIMESTAMP, ModifiedBy = p_userid WHERE ACHDefinitionID = p_achdefinitionid;
 $$;
 
 -- frmRefund: how many active ACH definitions a homeowner account has.
@@ -641,9 +654,9 @@ $$;
 CREATE OR REPLACE FUNCTION LoadClientACHDefinitions(p_clientid integer, p_validdate timestamp)
 RETURNS TABLE (UnitAccountID integer, ACHDefinitionID integer, ACHPaymentPlanID integer, PostingCodeID integer, TAcctID integer)
 LANGUAGE sql AS $$
-  SELECT d.UnitAccountID, d.ACHDefID, p.PaymentPlanID, p.PostingCodeID, p.TAcctID
+  SELECT d.UnitAccountID, d.ACHDefinitionID, p.ACHPaymentPlanID, p.PostingCodeID, p.TAcctID
   FROM ACHDefinitions d JOIN UnitAccounts ua ON ua.UnitAccountID = d.UnitAccountID
-  JOIN ACHPaymentPlans p ON p.ACHDefID = d.ACHDefID AND COALESCE(p.IsActive, true) AND NOT COALESCE(p.IsDeleted, false)
+  JOIN ACHPaymentPlans p ON p.ACHDefinitionID = d.ACHDefinitionID AND COALESCE(p.IsActive, true) AND NOT COALESCE(p.IsDeleted, false)
   WHERE ua.ClientID = p_clientid AND COALESCE(d.IsActive, true) AND NOT COALESCE(d.IsDeleted, false)
     AND (p_validdate IS NULL OR (COALESCE(p.StartDate, p_validdate) <= p_validdate AND COALESCE(p.EndDate, p_validdate) >= p_validdate))
   ORDER BY d.UnitAccountID;
@@ -1099,13 +1112,21 @@ LANGUAGE sql AS $$
   WHERE l.ClientID = p_clientid ORDER BY p.ProcessName, pc.PostingCode;
 $$;
 
--- DelinquencyProcessing: every client's process links (the caller also reads a second set, the
--- fee-type links, which the stand-in's one result set cannot carry; see LoadDelinquencyClientFeeTypeSettings).
+-- DelinquencyProcessing: every client's links of delinquency processes (DPLinks) and of fee types
+-- (DFTLinks) to posting codes: two result sets, each handed over as a cursor (the stand-in reads
+-- a procedure's cursors as its result sets).
 CREATE OR REPLACE FUNCTION LoadClientDelinquencySettings()
-RETURNS TABLE (DelinquencyProcessID integer, ClientID integer, PostingCodeID integer)
-LANGUAGE sql AS $$
-  SELECT l.DelinquencyProcessID, l.ClientID, l.PostingCodeID FROM LinkClientPCtoDelinquencyProcess l ORDER BY l.ClientID, l.DelinquencyProcessID;
-$$;
+RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+BEGIN
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadclientdelinquencysettings_dp') THEN EXECUTE 'CLOSE loadclientdelinquencysettings_dp'; END IF;
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadclientdelinquencysettings_dft') THEN EXECUTE 'CLOSE loadclientdelinquencysettings_dft'; END IF;
+  EXECUTE 'DECLARE loadclientdelinquencysettings_dp CURSOR WITH HOLD FOR
+    SELECT l.DelinquencyProcessID, l.ClientID, l.PostingCodeID FROM LinkClientPCtoDelinquencyProcess l ORDER BY l.ClientID, l.DelinquencyProcessID';
+  EXECUTE 'DECLARE loadclientdelinquencysettings_dft CURSOR WITH HOLD FOR
+    SELECT l.FeeTypeID, l.ClientID, l.PostingCodeID FROM LinkClientPCtoDelinquencyFeeType l ORDER BY l.ClientID, l.FeeTypeID';
+  RETURN NEXT 'loadclientdelinquencysettings_dp';
+  RETURN NEXT 'loadclientdelinquencysettings_dft';
+END $$;
 
 -- frmDelinquencyClientSelect: the clients the user may run delinquency for, with how many
 -- processes and fee types each has configured.
@@ -1524,4 +1545,555 @@ $$;
 CREATE OR REPLACE FUNCTION LoadClientProcessOverrides()
 RETURNS SETOF DelinquencyOverrides LANGUAGE sql AS $$
   SELECT * FROM DelinquencyOverrides WHERE StageID IS NULL AND NOT COALESCE(IsDeleted, false) ORDER BY ClientID, ProcessID;
+$$;
+
+-- ===================================================================== bank integration (lockbox files, bank batches, reports)
+
+-- The lockbox records of a bank batch (LockboxRecord(row)) with the account and owner they matched.
+CREATE OR REPLACE FUNCTION payments_lockbox_rows(p_bankbatchid bigint, p_bankid integer)
+RETURNS TABLE (RecordID integer, BankBatchID integer, ParentID integer, ExternalID bigint, BankPrimaryKey varchar, BankAccountNumber varchar, BankDataSource varchar,
+               BankDataType varchar, BatchID varchar, ClientID integer, ClientName varchar, UnitAccountID integer, UnitAccountNumber varchar, DisplayName varchar,
+               PostingCodeID integer, ARTransactionID integer, PostingDate timestamp, ItemAmount numeric(19,4), RefNumber varchar, Description text, ExtraData text,
+               MatchType integer, Matched boolean, Posted boolean, DoNotProcess boolean, ErrorMessage text, Source integer)
+LANGUAGE sql AS $$
+  SELECT r.RecordID, r.BankBatchID, r.ParentID, r.ExternalID, r.BankPrimaryKey, r.BankAccountNumber, r.BankDataSource, r.BankDataType, r.BatchID,
+         COALESCE(r.ClientID, ua.ClientID), c.ClientName, r.UnitAccountID, ua.AccountNumber, payments_owner_name(r.UnitAccountID), r.PostingCodeID, r.ARTransactionID,
+         r.PostingDate, r.ItemAmount, r.RefNumber, r.Description, r.ExtraData, r.MatchType, COALESCE(r.Matched, false), COALESCE(r.Posted, false),
+         COALESCE(r.DoNotProcess, false), r.ErrorMessage, r.Source
+  FROM LockboxRecords r JOIN BankBatches b ON b.BankBatchID = r.BankBatchID
+  LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = r.UnitAccountID LEFT JOIN Clients c ON c.ClientID = COALESCE(r.ClientID, ua.ClientID)
+  WHERE r.BankBatchID = p_bankbatchid AND (COALESCE(p_bankid, 0) = 0 OR b.BankID = p_bankid)
+  ORDER BY r.RecordID;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadLockboxRecordsByBankBatchID(p_bankbatchid integer, p_bankid integer)
+RETURNS TABLE (RecordID integer, BankBatchID integer, ParentID integer, ExternalID bigint, BankPrimaryKey varchar, BankAccountNumber varchar, BankDataSource varchar,
+               BankDataType varchar, BatchID varchar, ClientID integer, ClientName varchar, UnitAccountID integer, UnitAccountNumber varchar, DisplayName varchar,
+               PostingCodeID integer, ARTransactionID integer, PostingDate timestamp, ItemAmount numeric(19,4), RefNumber varchar, Description text, ExtraData text,
+               MatchType integer, Matched boolean, Posted boolean, DoNotProcess boolean, ErrorMessage text, Source integer)
+LANGUAGE sql AS $$ SELECT * FROM payments_lockbox_rows(p_bankbatchid, p_bankid) $$;
+
+CREATE OR REPLACE FUNCTION ABI_LoadLockboxRecordsByBankBatchID(p_bankbatchid bigint, p_bankid integer)
+RETURNS TABLE (RecordID integer, BankBatchID integer, ParentID integer, ExternalID bigint, BankPrimaryKey varchar, BankAccountNumber varchar, BankDataSource varchar,
+               BankDataType varchar, BatchID varchar, ClientID integer, ClientName varchar, UnitAccountID integer, UnitAccountNumber varchar, DisplayName varchar,
+               PostingCodeID integer, ARTransactionID integer, PostingDate timestamp, ItemAmount numeric(19,4), RefNumber varchar, Description text, ExtraData text,
+               MatchType integer, Matched boolean, Posted boolean, DoNotProcess boolean, ErrorMessage text, Source integer)
+LANGUAGE sql AS $$ SELECT * FROM payments_lockbox_rows(p_bankbatchid, p_bankid) $$;
+
+-- The posted records of a bank batch, by their bank's id (ExternalID) and AR transaction.
+CREATE OR REPLACE FUNCTION ABI_GetLockboxRecordPosted(p_bankbatchid bigint)
+RETURNS TABLE (RecordID integer, ExternalID bigint, ARTransactionID integer, Posted boolean)
+LANGUAGE sql AS $$
+  SELECT r.RecordID, r.ExternalID, r.ARTransactionID, true FROM LockboxRecords r
+  WHERE r.BankBatchID = p_bankbatchid AND COALESCE(r.Posted, false) AND COALESCE(r.ARTransactionID, 0) <> 0;
+$$;
+
+-- The record the bank knows by an id (LockboxRecord(row)), the latest first.
+CREATE OR REPLACE FUNCTION LoadLockboxRecord(p_externalid bigint)
+RETURNS TABLE (RecordID integer, BankBatchID integer, ParentID integer, ExternalID bigint, BankPrimaryKey varchar, BankAccountNumber varchar, BankDataSource varchar,
+               BankDataType varchar, BatchID varchar, ClientID integer, ClientName varchar, UnitAccountID integer, UnitAccountNumber varchar, DisplayName varchar,
+               PostingCodeID integer, ARTransactionID integer, PostingDate timestamp, ItemAmount numeric(19,4), RefNumber varchar, Description text, ExtraData text,
+               MatchType integer, Matched boolean, Posted boolean, DoNotProcess boolean, ErrorMessage text, Source integer)
+LANGUAGE sql AS $$
+  SELECT x.* FROM LockboxRecords r CROSS JOIN LATERAL payments_lockbox_rows(r.BankBatchID, NULL) x
+  WHERE r.ExternalID = p_externalid AND x.RecordID = r.RecordID ORDER BY r.RecordID DESC LIMIT 1;
+$$;
+
+-- Whether a bank's record (by its id) is already posted: the AR transaction it posted as, else 0.
+CREATE OR REPLACE FUNCTION AUTO_ISLockboxRecordPosted(p_externalid bigint)
+RETURNS TABLE (ARTransactionID integer) LANGUAGE sql AS $$
+  SELECT COALESCE((SELECT r.ARTransactionID FROM LockboxRecords r WHERE r.ExternalID = p_externalid AND COALESCE(r.Posted, false)
+                   AND COALESCE(r.ARTransactionID, 0) <> 0 ORDER BY r.RecordID DESC LIMIT 1), 0);
+$$;
+
+-- Whether a bank batch was already fully processed (its records all posted, as many as the bank sent).
+CREATE OR REPLACE FUNCTION AUTO_IsThisBankBatchSuccessful(p_bankbatchid bigint, p_attributedatacount integer)
+RETURNS TABLE (Success boolean) LANGUAGE sql AS $$
+  SELECT COALESCE((SELECT b.Success AND (p_attributedatacount IS NULL OR b.AttributeDataCount >= p_attributedatacount) FROM BankBatches b WHERE b.BankBatchID = p_bankbatchid), false);
+$$;
+CREATE OR REPLACE FUNCTION AUTO_IsThisBankBatchSuccessful(p_bankbatchid text, p_attributedatacount integer)
+RETURNS TABLE (Success boolean) LANGUAGE sql AS $$
+  SELECT s.Success FROM AUTO_IsThisBankBatchSuccessful(CASE WHEN p_bankbatchid ~ '^[0-9]+$' THEN p_bankbatchid::bigint END, p_attributedatacount) s;
+$$;
+
+-- After posting a batch: its transaction count and success flag follow its records.
+CREATE OR REPLACE FUNCTION AUTO_UpdateBBTransactions(p_bankbatchid integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE BankBatches b SET TransactionCount = (SELECT count(*) FROM LockboxRecords r WHERE r.BankBatchID = b.BankBatchID AND COALESCE(r.Posted, false)),
+         Success = NOT EXISTS (SELECT 1 FROM LockboxRecords r WHERE r.BankBatchID = b.BankBatchID AND NOT COALESCE(r.Posted, false) AND NOT COALESCE(r.DoNotProcess, false))
+  WHERE b.BankBatchID = p_bankbatchid;
+$$;
+
+-- A bank batch (BankBatch(row)).
+CREATE OR REPLACE FUNCTION LoadBankBatch(p_bankbatchid integer)
+RETURNS SETOF BankBatches LANGUAGE sql AS $$
+  SELECT * FROM BankBatches WHERE BankBatchID = p_bankbatchid;
+$$;
+
+-- A bank's lockbox batches not yet posted through.
+CREATE OR REPLACE FUNCTION LoadUnprocessedLockboxBankBatchesByBankID(p_bankid integer)
+RETURNS SETOF BankBatches LANGUAGE sql AS $$
+  SELECT * FROM BankBatches WHERE BankID = p_bankid AND NOT LockboxSuccess ORDER BY BatchDate, BankBatchID;
+$$;
+
+-- The dates of a bank's last ten batches from a date.
+CREATE OR REPLACE FUNCTION LastTenBankBatchDatesByBank(p_bankid integer, p_startdate timestamp)
+RETURNS TABLE (BatchDate timestamp) LANGUAGE sql AS $$
+  SELECT b.BatchDate FROM BankBatches b WHERE b.BankID = p_bankid AND b.BatchDate >= COALESCE(p_startdate, '-infinity')
+  ORDER BY b.BatchDate DESC LIMIT 10;
+$$;
+
+-- When a bank's lockbox was last run (its latest batch).
+CREATE OR REPLACE FUNCTION GetLastLockboxRunDateForBank(p_bankid integer)
+RETURNS TABLE (LastRunDate timestamp) LANGUAGE sql AS $$
+  SELECT max(b.BatchDate) FROM BankBatches b WHERE b.BankID = p_bankid;
+$$;
+
+-- The banks with an integration (UseAdvancedIntegration names it).
+CREATE OR REPLACE FUNCTION GetIntegratedBanks()
+RETURNS TABLE (BankID integer, Name varchar, UseAdvancedIntegration integer)
+LANGUAGE sql AS $$
+  SELECT b.BankID, b.Name, b.UseAdvancedIntegration
+  FROM Banks b WHERE COALESCE(b.UseAdvancedIntegration, 0) <> 0 AND NOT COALESCE(b.IsDeleted, false) ORDER BY b.Name;
+$$;
+
+-- The lockbox codes on the accounts of the banks of an integration partner.
+CREATE OR REPLACE FUNCTION LoadLockboxCodesForIntegratedBank(p_integrationpartnerid integer)
+RETURNS TABLE (LockboxCode varchar, ClientID integer, BankID integer)
+LANGUAGE sql AS $$
+  SELECT lc.LockboxCode, lc.ClientID, lc.BankID FROM payments_lockbox_codes() lc JOIN Banks b ON b.BankID = lc.BankID
+  WHERE COALESCE(b.IntegrationPartnerID, 0) = p_integrationpartnerid OR (COALESCE(p_integrationpartnerid, 0) = 0 AND COALESCE(b.UseAdvancedIntegration, 0) <> 0)
+  ORDER BY lc.LockboxCode;
+$$;
+
+-- The banks (ELMENIA ids) a lockbox code's account is at.
+CREATE OR REPLACE FUNCTION ABI_GetELMENIABankIDsFromLockboxCode(p_lockboxcode varchar)
+RETURNS TABLE (BankID integer, ELMENIAMgmtCoID varchar, LockboxCode varchar)
+LANGUAGE sql AS $$
+  SELECT b.BankID, b.ELMENIAMgmtCoID, lc.LockboxCode FROM payments_lockbox_codes() lc JOIN Banks b ON b.BankID = lc.BankID WHERE lc.LockboxCode = p_lockboxcode;
+$$;
+
+-- The homeowner accounts of the client a lockbox code belongs to, with where their payments post.
+CREATE OR REPLACE FUNCTION ABI_GetLockboxExtraDataByAssociation(p_lockboxcode varchar)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, PriorAccountNumber varchar, ClientID integer, ClientName varchar, GroupID integer, PostingCodeID integer,
+               TAcctID integer, DisplayName varchar, LockboxCode varchar)
+LANGUAGE sql AS $$
+  SELECT ua.UnitAccountID, ua.AccountNumber, ua.PriorAccountNumber, ua.ClientID, c.ClientName, ua.GroupID, lc.PostingCodeID, lc.TAcctID,
+         payments_owner_name(ua.UnitAccountID), lc.LockboxCode
+  FROM payments_lockbox_codes() lc JOIN UnitAccounts ua ON ua.ClientID = lc.ClientID AND NOT ua.IsDeleted JOIN Clients c ON c.ClientID = ua.ClientID
+  WHERE lc.LockboxCode = p_lockboxcode ORDER BY ua.AccountNumber;
+$$;
+
+-- The transaction accounts (ABI_LoadTransactionAccounts) with the clients that use them.
+CREATE OR REPLACE FUNCTION ABI_LoadTransactionAccounts()
+RETURNS TABLE (TAcctID integer, TAcctName varchar, SystemTAcctID varchar, ClientID integer, IsDefault boolean)
+LANGUAGE sql AS $$
+  SELECT ta.TAcctID, ta.TAcctName, ta.SystemTAcctID::varchar, l.ClientID, COALESCE(l.IsDefault, false)
+  FROM TransactionAccounts ta LEFT JOIN LinkClientToTransactionAccount l ON l.TAcctID = ta.TAcctID AND NOT COALESCE(l.IsDeleted, false)
+  WHERE NOT COALESCE(ta.IsDeleted, false) ORDER BY l.ClientID, ta.TAcctID;
+$$;
+
+-- A check image of a lockbox batch (and its ticket) noted for the records.
+CREATE OR REPLACE FUNCTION WriteToLockboxDocumentsTable(p_checkid integer, p_ticketcheckid integer, p_batchid varchar)
+RETURNS void LANGUAGE sql AS $$
+  INSERT INTO LockboxDocuments (CheckID, TicketCheckID, BatchID) VALUES (p_checkid, NULLIF(p_ticketcheckid, 0), p_batchid);
+$$;
+
+-- Lockbox reports (frmLockboxReports, AutomatedBankingIntegration): a bank's reports between two dates.
+CREATE OR REPLACE FUNCTION LoadLockboxReports(p_bankid integer, p_from timestamp, p_to timestamp)
+RETURNS TABLE (ReportID integer, LockboxFileID integer, BankID integer, BankBatchID integer, BankDataSource varchar, PostingDate timestamp, TransCount integer, DateCreated timestamp)
+LANGUAGE sql AS $$
+  SELECT r.ReportID, r.LockboxFileID, r.BankID, l.BBID, r.BankDataSource, COALESCE(b.BatchDate, r.DateCreated), r.TransCount, r.DateCreated
+  FROM LockboxReports r LEFT JOIN LinkBankBatchToLockboxFile l ON l.LBFileID = r.LockboxFileID LEFT JOIN BankBatches b ON b.BankBatchID = l.BBID
+  WHERE NOT r.IsDeleted AND (COALESCE(p_bankid, 0) = 0 OR r.BankID = p_bankid) AND COALESCE(b.BatchDate, r.DateCreated) BETWEEN p_from AND p_to
+  ORDER BY 6 DESC, r.ReportID;
+$$;
+
+-- The reports of a bank batch with how many of its records each covers (the caller also reads a
+-- second set, the batch's lockbox records, which the stand-in's one result set cannot carry).
+CREATE OR REPLACE FUNCTION DAT_GetBBIDsForLockboxReports(p_bankbatchid integer)
+RETURNS TABLE (ReportID integer, BankBatchID integer, BankID integer, BankDataSource varchar, DateCreated timestamp, PostedLRCount integer)
+LANGUAGE sql AS $$
+  SELECT r.ReportID, l.BBID, r.BankID, r.BankDataSource, r.DateCreated,
+         (SELECT count(*) FROM LockboxRecords x WHERE x.BankBatchID = l.BBID AND COALESCE(x.Posted, false) AND COALESCE(x.BankDataSource, '') = COALESCE(r.BankDataSource, ''))::integer
+  FROM LinkBankBatchToLockboxFile l JOIN LockboxReports r ON r.LockboxFileID = l.LBFileID AND NOT r.IsDeleted
+  WHERE l.BBID = p_bankbatchid ORDER BY r.ReportID;
+$$;
+
+-- A bank batch's posted records by data source, for its report (first of the two sets the caller reads).
+CREATE OR REPLACE FUNCTION DAT_LoadBBDataForReport(p_bankbatchid integer)
+RETURNS TABLE (BankDataSource varchar, RecordCount integer, Total numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT r.BankDataSource, count(*)::integer, sum(r.ItemAmount) FROM LockboxRecords r
+  WHERE r.BankBatchID = p_bankbatchid AND COALESCE(r.Posted, false) GROUP BY r.BankDataSource ORDER BY r.BankDataSource;
+$$;
+
+-- A bank batch's posted record count against its reports' counts.
+CREATE OR REPLACE FUNCTION DAT_ValidateBBLockboxReports(p_bankbatchid integer)
+RETURNS TABLE (PostedCount integer, ReportedCount integer)
+LANGUAGE sql AS $$
+  SELECT (SELECT count(*) FROM LockboxRecords x WHERE x.BankBatchID = p_bankbatchid AND COALESCE(x.Posted, false))::integer,
+         (SELECT COALESCE(sum(r.TransCount), 0) FROM LinkBankBatchToLockboxFile l JOIN LockboxReports r ON r.LockboxFileID = l.LBFileID AND NOT r.IsDeleted WHERE l.BBID = p_bankbatchid)::integer;
+$$;
+
+-- 070 AutoReconciliation: whether a bank transaction is already an auto-reconciliation item of a client's account.
+CREATE OR REPLACE FUNCTION AutoRecItemExists(p_clientid integer, p_accountid integer, p_transactionid integer)
+RETURNS TABLE (ItemExists boolean) LANGUAGE sql AS $$
+  SELECT EXISTS (SELECT 1 FROM AutoRecItems a WHERE a.ClientID = p_clientid AND a.AccountID = p_accountid AND a.RefNumber = p_transactionid::varchar AND NOT COALESCE(a.IsDeleted, false));
+$$;
+
+-- Western Alliance (ELMENIA): the bank accounts to fetch, the nightly transactions saved, read and committed.
+CREATE OR REPLACE FUNCTION ELMENIA_GetTPAccounts(p_bankid integer)
+RETURNS TABLE (AccountID integer, ClientID integer, BankAccountNumber varchar)
+LANGUAGE sql AS $$
+  SELECT a.AccountID, a.ClientID, a.BankAccountNumber FROM Accounts a
+  WHERE a.BankID = p_bankid AND COALESCE(a.BankAccountNumber, '') ~ '^[0-9]+$' AND NOT COALESCE(a.IsDeleted, false) ORDER BY a.AccountID;
+$$;
+
+CREATE OR REPLACE FUNCTION ELMENIA_SaveNightlyTransaction(p_accountnumber text, p_checknumber integer, p_description text, p_externaltransactioncode text,
+  p_institutionnumber text, p_ischecktransaction boolean, p_posteddate timestamp, p_tracenumber text, p_transactionamount numeric, p_transactioncodedescription text,
+  p_transactioncodetype text, p_transactiondate timestamp, p_transactionid integer)
+RETURNS TABLE (NewID integer) LANGUAGE sql AS $$
+  INSERT INTO ELMENIANightlyTransactions (AccountNumber, CheckNumber, Description, ExternalTransactionCode, InstitutionNumber, IsCheckTransaction, PostedDate, TraceNumber,
+                                          TransactionAmount, TransactionCodeDescription, TransactionCodeType, TransactionDate, TransactionID)
+  VALUES (p_accountnumber, p_checknumber, p_description, p_externaltransactioncode, p_institutionnumber, COALESCE(p_ischecktransaction, false), p_posteddate, p_tracenumber,
+          p_transactionamount, p_transactioncodedescription, p_transactioncodetype, p_transactiondate, p_transactionid)
+  RETURNING ID;
+$$;
+
+CREATE OR REPLACE FUNCTION ELMENIA_GetTPItems(p_bankaccountnumber text)
+RETURNS TABLE (ID integer, AccountNumber varchar, AccountID integer, ClientID integer, CheckNumber integer, Description text, IsCheckTransaction boolean, PostedDate timestamp,
+               TransactionAmount numeric(19,4), TransactionCodeType varchar, TransactionDate timestamp, TransactionID integer)
+LANGUAGE sql AS $$
+  SELECT n.ID, n.AccountNumber, a.AccountID, a.ClientID, n.CheckNumber, n.Description, n.IsCheckTransaction, n.PostedDate, n.TransactionAmount, n.TransactionCodeType,
+         n.TransactionDate, n.TransactionID
+  FROM ELMENIANightlyTransactions n LEFT JOIN Accounts a ON a.BankAccountNumber = n.AccountNumber
+  WHERE n.AccountNumber = p_bankaccountnumber AND NOT n.Committed ORDER BY n.TransactionDate, n.ID;
+$$;
+
+CREATE OR REPLACE FUNCTION ELMENIA_CommitItems(p_bankaccountnumber text)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE ELMENIANightlyTransactions SET Committed = true WHERE AccountNumber = p_bankaccountnumber;
+$$;
+
+-- ===================================================================== coupons, payment gateway, other loads
+
+-- 070 QueuedCoupon.Save: a coupon queued for output (0 inserts); output NewID.
+CREATE OR REPLACE FUNCTION SaveQueuedCoupon(p_id integer, p_clientid integer, p_unitaccountid integer, p_frequency integer, p_amount numeric, p_output boolean,
+  p_coupondate timestamp, p_startdate timestamp, p_enddate timestamp, p_tacctid integer, p_isdeleted boolean, p_userid integer)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE id integer := p_id;
+BEGIN
+  IF COALESCE(id, 0) = 0 THEN
+    INSERT INTO CouponQueue (ClientID, UnitAccountID, Frequency, Amount, Output, CouponDate, StartDate, EndDate, TAcctID, IsDeleted, CreatedBy)
+    VALUES (p_clientid, p_unitaccountid, p_frequency, p_amount, COALESCE(p_output, false), p_coupondate, p_startdate, p_enddate, p_tacctid, COALESCE(p_isdeleted, false), p_userid)
+    RETURNING CouponQueue.ID INTO id;
+  ELSE
+    UPDATE CouponQueue SET ClientID = p_clientid, UnitAccountID = p_unitaccountid, Frequency = p_frequency, Amount = p_amount, Output = COALESCE(p_output, false),
+           CouponDate = p_coupondate, StartDate = p_startdate, EndDate = p_enddate, TAcctID = p_tacctid, IsDeleted = COALESCE(p_isdeleted, false),
+           LastModified = LOCALTIMESTAMP, ModifiedBy = p_userid
+    WHERE CouponQueue.ID = id;
+  END IF;
+  RETURN QUERY SELECT id;
+END $$;
+
+-- 070 OutputQueuedCoupons: the coupons queued and not yet output.
+CREATE OR REPLACE FUNCTION GetCouponQueueObjects()
+RETURNS TABLE (CouponQueueID integer, ClientID integer, UnitAccountID integer, Frequency integer, Amount numeric(19,4), CouponDate timestamp, StartDate timestamp,
+               EndDate timestamp, TAcctID integer)
+LANGUAGE sql AS $$
+  SELECT q.ID, q.ClientID, q.UnitAccountID, q.Frequency, q.Amount, q.CouponDate, q.StartDate, q.EndDate, q.TAcctID FROM CouponQueue q
+  WHERE NOT q.Output AND NOT q.IsDeleted ORDER BY q.ClientID, q.UnitAccountID;
+$$;
+
+-- 070 ClientCouponOutput: a client's homeowner accounts with their lockbox code (the client's
+-- coupon data; the caller's table input of billing records is not needed to find them).
+CREATE OR REPLACE FUNCTION payments_coupon_rows(p_clientid integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, UnitAccountID integer, AccountNumber varchar, DisplayName varchar, Address1 varchar, City varchar, State varchar,
+               ZipCode varchar, LockboxCode varchar, TAcctID integer, BillingRecordID integer, BRFrequency integer, BRAmount numeric(19,4), BRStartDate timestamp,
+               BREndDate timestamp, IncludeQRCodeStatements boolean)
+LANGUAGE sql AS $$
+  SELECT ua.ClientID, c.ClientName, ua.UnitAccountID, ua.AccountNumber, payments_owner_name(ua.UnitAccountID), u.Address1, u.City, u.State, u.ZipCode,
+         lc.LockboxCode, COALESCE(b.TAcctID, lc.TAcctID), b.BillingRecordID, b.Frequency, b.Amount, b.StartDate, b.EndDate, false
+  FROM UnitAccounts ua JOIN Clients c ON c.ClientID = ua.ClientID LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  LEFT JOIN LATERAL (SELECT x.* FROM payments_lockbox_codes() x WHERE x.ClientID = ua.ClientID ORDER BY x.PostingCodeID LIMIT 1) lc ON true
+  LEFT JOIN BillingRecords b ON b.UnitAccountID = ua.UnitAccountID AND NOT COALESCE(b.IsDeleted, false)
+  WHERE ua.ClientID = p_clientid AND NOT ua.IsDeleted ORDER BY ua.AccountNumber;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadClientCouponData(p_clientid integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, UnitAccountID integer, AccountNumber varchar, DisplayName varchar, Address1 varchar, City varchar, State varchar,
+               ZipCode varchar, LockboxCode varchar, TAcctID integer, BillingRecordID integer, BRFrequency integer, BRAmount numeric(19,4), BRStartDate timestamp,
+               BREndDate timestamp, IncludeQRCodeStatements boolean)
+LANGUAGE sql AS $$ SELECT * FROM payments_coupon_rows(p_clientid) $$;
+
+-- The coupons queued for a client's homeowner accounts (CouponQueueID marks them output after).
+CREATE OR REPLACE FUNCTION LoadClientQueueCouponData(p_clientid integer)
+RETURNS TABLE (CouponQueueID integer, ClientID integer, ClientName varchar, UnitAccountID integer, AccountNumber varchar, DisplayName varchar, Address1 varchar, City varchar,
+               State varchar, ZipCode varchar, LockboxCode varchar, TAcctID integer, BillingRecordID integer, BRFrequency integer, BRAmount numeric(19,4), BRStartDate timestamp,
+               BREndDate timestamp, IncludeQRCodeStatements boolean)
+LANGUAGE sql AS $$
+  SELECT q.ID, r.ClientID, r.ClientName, r.UnitAccountID, r.AccountNumber, r.DisplayName, r.Address1, r.City, r.State, r.ZipCode, r.LockboxCode, COALESCE(q.TAcctID, r.TAcctID),
+         r.BillingRecordID, q.Frequency, q.Amount, q.StartDate, q.EndDate, r.IncludeQRCodeStatements
+  FROM CouponQueue q JOIN LATERAL (SELECT DISTINCT ON (x.UnitAccountID) x.* FROM payments_coupon_rows(p_clientid) x WHERE x.UnitAccountID = q.UnitAccountID) r ON true
+  WHERE q.ClientID = p_clientid AND NOT q.Output AND NOT q.IsDeleted AND r.LockboxCode IS NOT NULL
+  ORDER BY r.AccountNumber;
+$$;
+
+-- How many homeowner accounts of a client a billing record (or all its billing records) bills.
+CREATE OR REPLACE FUNCTION LoadClientCouponTotal(p_clientid integer, p_billingrecordid integer)
+RETURNS TABLE (CouponTotal integer) LANGUAGE sql AS $$
+  SELECT count(DISTINCT b.UnitAccountID)::integer FROM BillingRecords b JOIN UnitAccounts ua ON ua.UnitAccountID = b.UnitAccountID
+  WHERE ua.ClientID = p_clientid AND NOT COALESCE(b.IsDeleted, false) AND (p_billingrecordid IS NULL OR b.BillingRecordID = p_billingrecordid);
+$$;
+
+-- 070 CouponPrinting: a new owner's billing records on a transaction account.
+CREATE OR REPLACE FUNCTION LoadNewOwnerCouponData(p_unitaccountid integer, p_tacctid integer)
+RETURNS TABLE (BillingRecordID integer, UnitAccountID integer, PostingCodeID integer, TAcctID integer, Amount numeric(19,4), Frequency integer, StartDate timestamp,
+               EndDate timestamp, CalcType integer, Rounding integer, BillableSQFT integer, BillingValue numeric(19,4), PercentValue numeric(19,4), PostingDay integer)
+LANGUAGE sql AS $$
+  SELECT b.BillingRecordID, b.UnitAccountID, b.PostingCodeID, b.TAcctID, b.Amount, b.Frequency, b.StartDate, b.EndDate, b.CalcType, 0, 0, 1::numeric, 100::numeric, 1
+  FROM BillingRecords b WHERE b.UnitAccountID = p_unitaccountid AND (COALESCE(p_tacctid, 0) = 0 OR b.TAcctID = p_tacctid) AND NOT COALESCE(b.IsDeleted, false)
+  ORDER BY b.StartDate, b.BillingRecordID;
+$$;
+
+-- 070 CouponPrinting / 089 LeaseProfile: how many units a billing record's client has (and how
+-- many of them are billed by square feet: the same count where no areas are kept).
+CREATE OR REPLACE FUNCTION GetTotalBRUnitCount(p_billingrecordid integer)
+RETURNS TABLE (UnitCount integer) LANGUAGE sql AS $$
+  SELECT count(*)::integer FROM UnitAccounts ua
+  WHERE NOT ua.IsDeleted AND ua.ClientID = (SELECT x.ClientID FROM BillingRecords b JOIN UnitAccounts x ON x.UnitAccountID = b.UnitAccountID WHERE b.BillingRecordID = p_billingrecordid);
+$$;
+
+CREATE OR REPLACE FUNCTION GetTotalBRSFUnitCount(p_billingrecordid integer)
+RETURNS TABLE (UnitCount integer) LANGUAGE sql AS $$ SELECT * FROM GetTotalBRUnitCount(p_billingrecordid) $$;
+
+-- Payment gateway (CaliberGatewayPayLease): a client's lockbox codes, its owners as residents,
+-- the gateway's payments recorded, those to post and those whose status may still change.
+CREATE OR REPLACE FUNCTION CPG_GetLockboxCodeForClientID(p_clientid integer)
+RETURNS TABLE (LockBoxCode varchar) LANGUAGE sql AS $$
+  SELECT lc.LockboxCode FROM payments_lockbox_codes() lc WHERE lc.ClientID = p_clientid ORDER BY lc.LockboxCode;
+$$;
+
+CREATE OR REPLACE FUNCTION CPG_GetOwnersFromClientID(p_clientid integer)
+RETURNS TABLE (ResidentID varchar, SecondaryResidentID varchar, UnitID integer, UnitAccountID integer, ContactID integer, NameOption integer, FirstName varchar, LastName varchar,
+               Name varchar, StreetAddress varchar, City varchar, State varchar, ZipCode varchar, Phone varchar, LockboxCode varchar, Hold boolean, ClientID integer)
+LANGUAGE sql AS $$
+  SELECT (ua.UnitID || '|' || c.ContactID || '|0')::varchar, ua.AccountNumber, ua.UnitID, ua.UnitAccountID, c.ContactID, 0, c.FirstName, c.LastName,
+         (COALESCE(c.FirstName || ' ', '') || COALESCE(c.LastName, ''))::varchar, u.Address1, u.City, u.State, u.ZipCode, NULL::varchar,
+         (SELECT lc.LockboxCode FROM payments_lockbox_codes() lc WHERE lc.ClientID = ua.ClientID ORDER BY lc.PostingCodeID LIMIT 1), COALESCE(ua.OnHold, false), ua.ClientID
+  FROM UnitAccounts ua JOIN LinkContactToUnitAccount l ON l.UnitAccountID = ua.UnitAccountID JOIN Contacts c ON c.ContactID = l.ContactID LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  WHERE ua.ClientID = p_clientid AND NOT ua.IsDeleted AND COALESCE(ua.IsCurrent, true) AND NOT c.IsDeleted ORDER BY ua.AccountNumber, c.ContactID;
+$$;
+
+CREATE OR REPLACE FUNCTION CPG_PostGatewayTransaction(p_transactionid varchar, p_transactiondate timestamp, p_transactiontype varchar, p_unitamount numeric, p_totalamount numeric,
+  p_lockboxcode varchar, p_customerid integer, p_clientid integer, p_unitid integer, p_unitaccountid integer, p_contactid integer, p_nameoption integer, p_status varchar, p_hmac varchar)
+RETURNS void LANGUAGE sql AS $$
+  INSERT INTO GatewayTransactions (TransactionID, TransactionDate, TransactionType, UnitAmount, TotalAmount, LockboxCode, CustomerID, ClientID, UnitID, UnitAccountID, ContactID,
+                                   NameOption, Status, HMAC, Posted)
+  VALUES (p_transactionid, p_transactiondate, p_transactiontype, p_unitamount, p_totalamount, p_lockboxcode, p_customerid, p_clientid, p_unitid, p_unitaccountid, p_contactid,
+          p_nameoption, p_status, p_hmac, true)
+  ON CONFLICT (TransactionID) DO UPDATE SET Status = EXCLUDED.Status, Posted = true;
+$$;
+
+CREATE OR REPLACE FUNCTION CPG_GetUnPostedTransactions()
+RETURNS TABLE (TransactionID varchar, TransactionDate timestamp, TransactionType varchar, UnitAmount numeric(19,4), TotalAmount numeric(19,4), LockboxCode varchar,
+               CustomerID integer, ClientID integer, UnitID integer, UnitAccountID integer, ContactID integer, NameOption integer, Status varchar, HMAC varchar)
+LANGUAGE sql AS $$
+  SELECT g.TransactionID, g.TransactionDate, g.TransactionType, g.UnitAmount, g.TotalAmount, g.LockboxCode, g.CustomerID, g.ClientID, g.UnitID, g.UnitAccountID, g.ContactID,
+         g.NameOption, g.Status, g.HMAC
+  FROM GatewayTransactions g WHERE NOT g.Posted ORDER BY g.TransactionDate;
+$$;
+
+CREATE OR REPLACE FUNCTION CPG_GetPendingTransactions()
+RETURNS TABLE (TransactionID varchar, UnitID integer, ContactID integer, NameOption integer, Status varchar, ClientID integer, UnitAccountID integer, TotalAmount numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT g.TransactionID, g.UnitID, g.ContactID, g.NameOption, g.Status, g.ClientID, g.UnitAccountID, g.TotalAmount FROM GatewayTransactions g
+  WHERE upper(COALESCE(g.Status, '')) NOT IN ('APPROVED', 'RETURNED', 'REFUNDED', 'CANCELLED') ORDER BY g.TransactionDate;
+$$;
+
+CREATE OR REPLACE FUNCTION CPG_UpdateTransaction(p_transactionid varchar, p_status varchar)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE GatewayTransactions SET Status = p_status WHERE TransactionID = p_transactionid;
+$$;
+
+-- MutualPay: the AP payments not yet submitted, and one marked submitted.
+CREATE OR REPLACE FUNCTION MP_GetPayments()
+RETURNS TABLE (PaymentID integer, ClientID integer, PaymentGLAccountID integer, PayeeName varchar, Amount numeric(19,4), PaymentDate timestamp, CheckNumber varchar)
+LANGUAGE sql AS $$
+  SELECT p.PaymentID, p.ClientID, p.PaymentGLAccountID, p.PayeeName, p.Amount, p.PaymentDate, p.CheckNumber FROM Payments p
+  WHERE NOT COALESCE(p.SubmittedToMutualPay, false) AND NOT COALESCE(p.Voided, false) AND NOT COALESCE(p.IsDeleted, false) ORDER BY p.ClientID, p.PaymentID;
+$$;
+
+CREATE OR REPLACE FUNCTION MP_UpdatePayment(p_paymentid integer)
+RETURNS void LANGUAGE sql AS $$
+  UPDATE Payments SET SubmittedToMutualPay = true WHERE PaymentID = p_paymentid;
+$$;
+
+-- frmDepositEntry: whether payments on a homeowner account are held.
+CREATE OR REPLACE FUNCTION IsUnitAccountOnHold(p_unitaccountid integer)
+RETURNS TABLE (OnHold boolean) LANGUAGE sql AS $$
+  SELECT COALESCE((SELECT ua.OnHold FROM UnitAccounts ua WHERE ua.UnitAccountID = p_unitaccountid), false);
+$$;
+
+-- frmOtherDeposits: a client's GL accounts, income accounts marked.
+CREATE OR REPLACE FUNCTION LoadAllAccountsPlusIncome(p_clientid integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer, IsIncome boolean)
+LANGUAGE sql AS $$
+  SELECT a.AccountID, a.AccountNumber, a.AccountName, a.AccountTypeID, COALESCE(t.AccountType = 'Income', false)
+  FROM Accounts a LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+  WHERE a.ClientID = p_clientid AND NOT COALESCE(a.IsDeleted, false) ORDER BY a.AccountNumber;
+$$;
+
+-- 019 Import: each client's transaction accounts.
+CREATE OR REPLACE FUNCTION LoadAllClientTransactionAccounts()
+RETURNS TABLE (ClientID integer, TAcctID integer, TAcctName varchar, IsDefault boolean)
+LANGUAGE sql AS $$
+  SELECT l.ClientID, l.TAcctID, ta.TAcctName, COALESCE(l.IsDefault, false) FROM LinkClientToTransactionAccount l JOIN TransactionAccounts ta ON ta.TAcctID = l.TAcctID
+  WHERE NOT COALESCE(l.IsDeleted, false) ORDER BY l.ClientID, l.TAcctID;
+$$;
+
+-- 019 Import: a client's homeowner accounts and their contacts; all clients in short.
+CREATE OR REPLACE FUNCTION LoadAllUnitAccountsFromClientID(p_clientid integer)
+RETURNS SETOF UnitAccounts LANGUAGE sql AS $$
+  SELECT * FROM UnitAccounts WHERE ClientID = p_clientid AND NOT IsDeleted ORDER BY AccountNumber;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadAllUnitAccountContactsFromClientID(p_clientid integer)
+RETURNS TABLE (UnitAccountID integer, ContactID integer, FirstName varchar, LastName varchar, DisplayName varchar, IsPrimary boolean)
+LANGUAGE sql AS $$
+  SELECT l.UnitAccountID, c.ContactID, c.FirstName, c.LastName, (COALESCE(c.FirstName || ' ', '') || COALESCE(c.LastName, ''))::varchar, COALESCE(l.IsPrimary, false)
+  FROM LinkContactToUnitAccount l JOIN Contacts c ON c.ContactID = l.ContactID JOIN UnitAccounts ua ON ua.UnitAccountID = l.UnitAccountID
+  WHERE ua.ClientID = p_clientid AND NOT ua.IsDeleted AND NOT c.IsDeleted ORDER BY l.UnitAccountID, c.ContactID;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadShallowClients()
+RETURNS TABLE (ClientID integer, ClientName varchar, ClientCode varchar, DivisionID integer)
+LANGUAGE sql AS $$
+  SELECT c.ClientID, c.ClientName, c.ClientCode, c.DivisionID FROM Clients c WHERE NOT c.IsDeleted ORDER BY c.ClientName;
+$$;
+
+-- Clients a user may pick (frmClientSelect lists): active clients, of a division's parent when given.
+CREATE OR REPLACE FUNCTION LoadClientsShort(p_userid integer, p_divparentid integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, DivisionID integer)
+LANGUAGE sql AS $$
+  SELECT c.ClientID, c.ClientName, c.DivisionID FROM Clients c
+  WHERE NOT c.IsDeleted AND NOT c.InActive AND (COALESCE(p_divparentid, 0) = 0 OR c.DivisionID = p_divparentid) ORDER BY c.ClientName;
+$$;
+
+-- frmACH: the names an ACH definition may carry (the homeowner account's contacts).
+CREATE OR REPLACE FUNCTION LoadAllOwnerNamePossibilities(p_unitaccountid integer)
+RETURNS TABLE (ContactID integer, Name varchar) LANGUAGE sql AS $$
+  SELECT c.ContactID, (COALESCE(c.FirstName || ' ', '') || COALESCE(c.LastName, ''))::varchar FROM LinkContactToUnitAccount l JOIN Contacts c ON c.ContactID = l.ContactID
+  WHERE l.UnitAccountID = p_unitaccountid AND NOT c.IsDeleted ORDER BY c.ContactID;
+$$;
+
+-- frmDepositEntryBatchViewer (reverse a GL deposit): the GL entries of a transaction.
+CREATE OR REPLACE FUNCTION LoadGLTransactionDetail(p_transactionid integer)
+RETURNS TABLE (GLTransactionID integer, ClientID integer, PostingDate timestamp, Amount numeric(19,4), Description varchar, DebitGLAccountID integer, CreditGLAccountID integer,
+               CostCenterID integer, RefNumber varchar, BatchID integer, Reversed boolean, ReversalID integer, AddToDepositSlip boolean, GLDepositID integer)
+LANGUAGE sql AS $$
+  SELECT g.TransactionID, min(g.ClientID), min(g.PostingDate), max(g.Amount), min(g.Description)::varchar,
+         min(g.AccountID) FILTER (WHERE g.Debit), min(g.AccountID) FILTER (WHERE NOT g.Debit), min(g.CostCenterID), NULL::varchar, NULL::integer, false, 0,
+         EXISTS (SELECT 1 FROM DepositItems i WHERE i.GLTransactionID = g.TransactionID AND NOT i.IsDeleted), g.TransactionID
+  FROM GeneralLedger g WHERE g.TransactionID = p_transactionid AND NOT COALESCE(g.IsDeleted, false) GROUP BY g.TransactionID;
+$$;
+
+-- GL viewer / frmAppliedPaymentsBatchViewer: the homeowner accounts and transaction accounts of a
+-- GL transaction, with the payments applied in it.
+CREATE OR REPLACE FUNCTION LoadUnitTransactionAccountDetailsFromGL(p_transactionid integer)
+RETURNS TABLE (ID integer, ARTransactionID integer, PaymentTransactionID integer, UnitAccountID integer, AccountNumber varchar, TAcctID integer, ClientID integer,
+               PostingDate timestamp, Amount numeric(19,4), Description varchar, DisplayName varchar)
+LANGUAGE sql AS $$
+  SELECT a.ID, a.ARTransChargeID, a.ARTransPaymentID, t.UnitAccountID, ua.AccountNumber, t.TAcctID, t.ClientID, a.PostingDate, a.Amount, t.Description, payments_owner_name(t.UnitAccountID)
+  FROM AppliedPayments a JOIN ARTransactions t ON t.ARTransactionID = a.ARTransChargeID LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID
+  WHERE a.GLTransactionID = p_transactionid AND NOT COALESCE(a.IsDeleted, false)
+  UNION ALL
+  SELECT NULL, t.ARTransactionID, NULL, t.UnitAccountID, ua.AccountNumber, t.TAcctID, t.ClientID, t.PostingDate, t.Amount, t.Description, payments_owner_name(t.UnitAccountID)
+  FROM ARTransactions t LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID
+  WHERE t.GLTransactionID = p_transactionid AND NOT COALESCE(t.IsDeleted, false)
+    AND NOT EXISTS (SELECT 1 FROM AppliedPayments a WHERE a.GLTransactionID = p_transactionid AND NOT COALESCE(a.IsDeleted, false))
+  ORDER BY 5, 2;
+$$;
+
+-- Rolls back the GL entries of a transaction token (ARAutomation, central disbursing).
+CREATE OR REPLACE FUNCTION RollbackGLTransactions(p_transactionid integer)
+RETURNS void LANGUAGE sql AS $$
+  DELETE FROM GeneralLedger WHERE TransactionID = p_transactionid;
+$$;
+
+-- Delinquency statements: a homeowner account's owners on a transaction account, with the account's balance there.
+CREATE OR REPLACE FUNCTION GetStatementDetailsByTacct(p_unitaccountid integer, p_tacctid integer)
+RETURNS TABLE (UnitAccountID integer, TAcctID integer, ContactID integer, AccountNumber varchar, DisplayName varchar, r_Address1 varchar, r_Address2 varchar, r_UnitNumber varchar,
+               r_City varchar, r_State varchar, r_Zip varchar, Balance numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT ua.UnitAccountID, p_tacctid, c.ContactID, ua.AccountNumber, (COALESCE(c.FirstName || ' ', '') || COALESCE(c.LastName, ''))::varchar,
+         u.Address1, u.Address2, u.UnitNumber, u.City, u.State, u.ZipCode,
+         COALESCE((SELECT sum(t.Amount) FROM ARTransactions t WHERE t.UnitAccountID = ua.UnitAccountID AND (COALESCE(p_tacctid, 0) = 0 OR t.TAcctID = p_tacctid) AND NOT COALESCE(t.IsDeleted, false)), 0)
+  FROM UnitAccounts ua JOIN LinkContactToUnitAccount l ON l.UnitAccountID = ua.UnitAccountID JOIN Contacts c ON c.ContactID = l.ContactID LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  WHERE ua.UnitAccountID = p_unitaccountid ORDER BY c.ContactID;
+$$;
+
+-- frmDelinquency: the statements kept for a delinquency.
+CREATE OR REPLACE FUNCTION LoadAllStatements(p_refid integer, p_reftype integer)
+RETURNS TABLE (StatementID integer, StatementDate timestamp) LANGUAGE sql AS $$
+  SELECT s.StatementID, s.StatementDate FROM Statements s WHERE s.RefID = p_refid AND s.RefType = p_reftype ORDER BY s.StatementDate DESC;
+$$;
+
+-- frmDelinquency: documents kept for a delinquency.
+CREATE OR REPLACE FUNCTION LoadAllDocuments(p_refid integer, p_reftype integer)
+RETURNS TABLE (PDocID integer, Name varchar, DateCreated timestamp) LANGUAGE sql AS $$
+  SELECT d.PDocID, d.Name, d.DateCreated FROM PDocuments d WHERE d.RefID = p_refid AND d.RefType = p_reftype AND NOT COALESCE(d.IsDeleted, false) ORDER BY d.DateCreated DESC;
+$$;
+
+-- 019 Import: custom field values (0 inserts); output NewID.
+CREATE OR REPLACE FUNCTION WriteCustomFieldData(p_id integer, p_refid integer, p_reftype integer, p_cfid integer, p_cfvalue text, p_isdeleted boolean, p_userid integer)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE id integer := p_id;
+BEGIN
+  IF COALESCE(id, 0) = 0 THEN
+    SELECT d.ID INTO id FROM CFData d WHERE d.RefID = p_refid AND d.RefType = p_reftype AND d.CFID = p_cfid AND NOT COALESCE(d.IsDeleted, false) LIMIT 1;
+  END IF;
+  IF id IS NULL OR id = 0 THEN
+    INSERT INTO CFData (RefID, RefType, CFID, CFValue, IsDeleted, CreatedBy) VALUES (p_refid, p_reftype, p_cfid, p_cfvalue, COALESCE(p_isdeleted, false), p_userid)
+    RETURNING CFData.ID INTO id;
+  ELSE
+    UPDATE CFData SET CFValue = p_cfvalue, IsDeleted = COALESCE(p_isdeleted, false) WHERE CFData.ID = id;
+  END IF;
+  RETURN QUERY SELECT id;
+END $$;
+
+-- 070 AutoFines: a client's compliance posting settings (ARTransactionClient(row)).
+CREATE OR REPLACE FUNCTION LoadTransaction_Client(p_clientid integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, ARBasis integer, ComplianceCostCenterID integer, CompliancePostingCodeID integer, ComplianceTransactionAccountID integer)
+LANGUAGE sql AS $$
+  SELECT c.ClientID, c.ClientName, c.ARBasis, c.ComplianceCostCenterID, c.CompliancePostingCodeID, c.ComplianceTransactionAccountID FROM Clients c WHERE c.ClientID = p_clientid;
+$$;
+
+-- 070 AutoFines: open violations whose item carries a fine assessed automatically, with the
+-- owner, the client's compliance settings and the last compliance charge on the account.
+CREATE OR REPLACE FUNCTION GetAutoFineViolations()
+RETURNS TABLE (ViolationID integer, ViolationNumber varchar, ClientID integer, ClientName varchar, GroupID integer, GroupCostCenterID integer, UnitAccountID integer,
+               Owner varchar, Address varchar, ItemName varchar, CategoryName varchar, StageName varchar, FineAmount numeric(19,4), AutoAssessFreq integer, AutoAssessNum integer,
+               LastFineDate timestamp, LastFineAmount numeric(19,4), ARBasis integer, ComplianceCostCenterID integer, CompliancePostingCodeID integer, ComplianceTransactionAccountID integer)
+LANGUAGE sql AS $$
+  SELECT v.ViolationID, v.ViolationNumber, v.ClientID, c.ClientName, v.GroupID, g.CostCenterID, v.UnitAccountID, payments_owner_name(v.UnitAccountID), u.Address1,
+         k.ItemName, kc.CategoryName, NULL::varchar, k.FineAmount, k.AutoAssessFreq, k.AutoAssessNum, lf.PostingDate, lf.Amount,
+         c.ARBasis, c.ComplianceCostCenterID, c.CompliancePostingCodeID, c.ComplianceTransactionAccountID
+  FROM Violations v JOIN KBItems k ON k.KBItemID = v.KBItemID JOIN Clients c ON c.ClientID = v.ClientID
+  LEFT JOIN KBCategories kc ON kc.KBCatID = k.KBCatID LEFT JOIN Groups g ON g.GroupID = v.GroupID LEFT JOIN Units u ON u.UnitID = v.UnitID
+  LEFT JOIN LATERAL (SELECT t.PostingDate, t.Amount FROM ARTransactions t WHERE t.UnitAccountID = v.UnitAccountID AND t.PostingCodeID = c.CompliancePostingCodeID
+                     AND NOT COALESCE(t.IsDeleted, false) ORDER BY t.PostingDate DESC LIMIT 1) lf ON true
+  WHERE v.ClosedDate IS NULL AND NOT COALESCE(v.IsDeleted, false) AND COALESCE(k.FineAmount, 0) > 0 AND COALESCE(k.AutoAssessFreq, 0) > 0
+  ORDER BY v.ClientID, v.ViolationID;
+$$;
+
+-- 019 frmDataMapperStandard: the custom fields of a client and group (their types, what they are kept on).
+CREATE OR REPLACE FUNCTION LoadUnitCustomFields(p_clientid integer, p_groupid integer)
+RETURNS TABLE (ID integer, CFDisplayName text, DataType integer, RefType integer)
+LANGUAGE sql AS $$
+  SELECT DISTINCT t.ID, t.CFDisplayName, t.CFDataType, l.TargetRefType
+  FROM CFTypes t JOIN CFLinks l ON l.CFTypeID = t.ID AND NOT COALESCE(l.IsDeleted, false)
+  WHERE NOT COALESCE(t.IsDeleted, false) AND (l.RefID = p_clientid OR (COALESCE(p_groupid, 0) <> 0 AND l.RefID = p_groupid))
+  ORDER BY t.CFDisplayName;
 $$;
