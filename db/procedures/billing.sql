@@ -659,9 +659,9 @@ $$;
 
 -- frmAREntry, frmAREntryCOE: "EXEC [GetUnitAccountACHDefinitions] unitAccountID" -> the account's active ACH definitions.
 CREATE OR REPLACE FUNCTION GetUnitAccountACHDefinitions(p_UnitAccountID integer)
-RETURNS TABLE (ACHDefinitionID integer, UnitAccountID integer, Name varchar, NameOnAccount varchar, BankName varchar)
+RETURNS TABLE (ACHDefinitionID integer, UnitAccountID integer, Name varchar, BankName varchar)
 LANGUAGE sql AS $$
-  SELECT a.ACHDefinitionID, a.UnitAccountID, a.Name::varchar, a.NameOnAccount::varchar, a.BankName::varchar
+  SELECT a.ACHDefinitionID, a.UnitAccountID, a.Name::varchar, a.BankName::varchar
   FROM ACHDefinitions a
   WHERE a.UnitAccountID = p_UnitAccountID AND NOT COALESCE(a.IsDeleted, false) AND COALESCE(a.IsActive, true)
   ORDER BY a.Name, a.ACHDefinitionID;
