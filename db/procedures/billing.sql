@@ -755,3 +755,32 @@ LANGUAGE sql AS $$
   WHERE c.ClientID = p_ClientID AND NOT COALESCE(c.IsDeleted, false)
   ORDER BY (c.CostCenterID = (SELECT g.CostCenterID FROM Groups g WHERE g.GroupID = p_GroupID)) DESC NULLS LAST, c.CostCenterNumber;
 $$;
+
+-- frmBillingPreviewDX (posting): "EXEC GetOpenDepositAutomated clientID, accountID, userID, allowMultiple (1/0)" (scalar)
+-- -> the open deposit the billing's payments go to, opened when there is none (as GetOpenDepositID).
+CREATE OR REPLACE FUNCTION GetOpenDepositAutomated(p_ClientID integer, p_AccountID integer, p_UserID integer, p_AllowMultiple integer)
+RETURNS TABLE (DepositID integer) LANGUAGE sql AS $$
+  SELECT * FROM GetOpenDepositID(p_ClientID, p_AccountID, p_UserID, p_AllowMultiple);
+$$;
+
+-- frmBillingPreviewDX: "EXEC GetOwnerAccountUnitByUnitID unitID" -> the home's current account with its owners and address.
+CREATE OR REPLACE FUNCTION GetOwnerAccountUnitByUnitID(p_UnitID integer)
+RETURNS TABLE (OwnerID integer, OwnerName varchar, UnitAccountID integer, UnitAccountNumber varchar, UnitAddress varchar)
+LANGUAGE sql AS $$
+  SELECT 0, ua.OfficialDeedNames::varchar, ua.UnitAccountID, ua.AccountNumber::varchar, trim(concat_ws(' ', u.Address1, u.Address2))::varchar
+  FROM UnitAccounts ua JOIN Units u ON u.UnitID = ua.UnitID
+  WHERE ua.UnitID = p_UnitID AND COALESCE(ua.IsCurrent, false) AND NOT COALESCE(ua.IsDeleted, false)
+  ORDER BY ua.UnitAccountID DESC LIMIT 1;
+$$;
+
+-- frmRunStatements: "EXEC [GetStatementClientsPerBank] bankID, userID" -> the associations with an account at the bank
+-- or a statement definition for it.
+CREATE OR REPLACE FUNCTION GetStatementClientsPerBank(p_BankID integer, p_UserID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar)
+LANGUAGE sql AS $$
+  SELECT c.ClientID, c.ClientName::varchar FROM Clients c
+  WHERE NOT COALESCE(c.IsDeleted, false)
+    AND (EXISTS (SELECT 1 FROM Accounts a WHERE a.ClientID = c.ClientID AND a.BankID = p_BankID AND NOT COALESCE(a.IsDeleted, false))
+      OR EXISTS (SELECT 1 FROM StatementDefinitions d WHERE d.ClientID = c.ClientID AND d.BankID = p_BankID AND NOT COALESCE(d.IsDeleted, false)))
+  ORDER BY c.ClientName;
+$$;
