@@ -784,3 +784,10 @@ LANGUAGE sql AS $$
       OR EXISTS (SELECT 1 FROM StatementDefinitions d WHERE d.ClientID = c.ClientID AND d.BankID = p_BankID AND NOT COALESCE(d.IsDeleted, false)))
   ORDER BY c.ClientName;
 $$;
+
+-- frmSELLATECTransactionAccount (voiding a central disbursing invoice): "EXEC [CheckForCDPayments] invoiceID" (scalar)
+-- -> how many payments were made on the invoice.
+CREATE OR REPLACE FUNCTION CheckForCDPayments(p_InvoiceID integer)
+RETURNS integer LANGUAGE sql AS $$
+  SELECT count(*)::integer FROM LinkInvoiceToPayment WHERE InvoiceID = p_InvoiceID AND NOT COALESCE(IsDeleted, false);
+$$;
