@@ -791,3 +791,15 @@ CREATE OR REPLACE FUNCTION CheckForCDPayments(p_InvoiceID integer)
 RETURNS integer LANGUAGE sql AS $$
   SELECT count(*)::integer FROM LinkInvoiceToPayment WHERE InvoiceID = p_InvoiceID AND NOT COALESCE(IsDeleted, false);
 $$;
+
+-- frmBillingRecord: "EXEC LoadAllUnitsFromClientID clientID" -> the client's homes with their group and billing values.
+CREATE OR REPLACE FUNCTION LoadAllUnitsFromClientID(p_ClientID integer)
+RETURNS TABLE (UnitID integer, GroupID integer, GroupName varchar, LotNumber varchar, Address1 varchar, Address2 varchar, UnitNumber varchar,
+               BillableSQFT integer, BillingValue numeric(28,12), RentalAmount numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT u.UnitID, u.GroupID, g.GroupName::varchar, u.LotNumber::varchar, u.Address1::varchar, u.Address2::varchar, u.UnitNumber::varchar,
+         COALESCE(u.BillableSQFT, 0)::integer, COALESCE(u.BillingValue, 0)::numeric(28,12), COALESCE(u.RentalAmount, 0)::numeric(19,4)
+  FROM Units u LEFT JOIN Groups g ON g.GroupID = u.GroupID
+  WHERE u.ClientID = p_ClientID AND NOT COALESCE(u.IsDeleted, false)
+  ORDER BY g.GroupName, u.LotNumber, u.UnitNumber, u.UnitID;
+$$;
