@@ -636,3 +636,170 @@ BEGIN
   END IF;
   RETURN v_ID;
 END $$;
+
+-- FrmPendingCouponQueue: "EXEC [GetPendingCouponQueueObjects]" -> the queued coupon books with their association,
+-- account number and owners' names.
+CREATE OR REPLACE FUNCTION GetPendingCouponQueueObjects()
+RETURNS TABLE (ID integer, ClientID integer, UnitAccountID integer, Client varchar, AccountNumber varchar, OwnerName varchar,
+               StartDate timestamp, EndDate timestamp, Amount numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT q.ID, q.ClientID, q.UnitAccountID, c.ClientName::varchar, ua.AccountNumber::varchar, ua.OfficialDeedNames::varchar,
+         q.StartDate, q.EndDate, COALESCE(q.Amount, 0)
+  FROM CouponQueue q LEFT JOIN Clients c ON c.ClientID = q.ClientID LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = q.UnitAccountID
+  WHERE NOT COALESCE(q.IsDeleted, false)
+  ORDER BY c.ClientName, ua.AccountNumber, q.ID;
+$$;
+
+-- FrmPendingCouponQueue (Delete): (@ItemID, @UserID) -> the item leaves the queue.
+CREATE OR REPLACE FUNCTION RemoveQueuedCoupon(p_ItemID integer, p_UserID integer)
+RETURNS integer LANGUAGE sql AS $$
+  UPDATE CouponQueue SET IsDeleted = true, ModifiedBy = p_UserID, LastModified = LOCALTIMESTAMP WHERE ID = p_ItemID;
+  SELECT p_ItemID;
+$$;
+
+-- frmAREntry, frmAREntryCOE: "EXEC [GetUnitAccountACHDefinitions] unitAccountID" -> the account's active ACH definitions.
+CREATE OR REPLACE FUNCTION GetUnitAccountACHDefinitions(p_UnitAccountID integer)
+RETURNS TABLE (ACHDefinitionID integer, UnitAccountID integer, Name varchar, BankName varchar)
+LANGUAGE sql AS $$
+  SELECT a.ACHDefinitionID, a.UnitAccountID, a.Name::varchar, a.BankName::varchar
+  FROM ACHDefinitions a
+  WHERE a.UnitAccountID = p_UnitAccountID AND NOT COALESCE(a.IsDeleted, false) AND COALESCE(a.IsActive, true)
+  ORDER BY a.Name, a.ACHDefinitionID;
+$$;
+
+-- frmBillingEntry, frmBillingPreviewDX, FrmDelinquencyEntry: "EXEC LoadAccountsOwnersAddresses clientID" -> the client's
+-- accounts with their home's address and owners' names (RentalClient: the home is a rental).
+CREATE OR REPLACE FUNCTION LoadAccountsOwnersAddresses(p_ClientID integer)
+RETURNS TABLE (UnitAccountID integer, UnitID integer, GroupID integer, ClientID integer, AccountNumber varchar, Owner varchar, OwnerID integer,
+               Address varchar, IsCurrent boolean, AccountingHold boolean, Hold boolean, RentalClient boolean)
+LANGUAGE sql AS $$
+  SELECT ua.UnitAccountID, ua.UnitID, COALESCE(ua.GroupID, u.GroupID), ua.ClientID, ua.AccountNumber::varchar, ua.OfficialDeedNames::varchar, 0,
+         trim(concat_ws(' ', u.Address1, u.Address2))::varchar, COALESCE(ua.IsCurrent, false), COALESCE(ua.AccountingHold, false),
+         COALESCE(ua.Hold, false), COALESCE(u.IsHOARental, false)
+  FROM UnitAccounts ua LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  WHERE ua.ClientID = p_ClientID AND NOT COALESCE(ua.IsDeleted, false)
+  ORDER BY ua.AccountNumber;
+$$;
+
+-- frmBilling (@ClientID): the client's accounts with their owners and addresses (as LoadAccountsOwnersAddresses).
+CREATE OR REPLACE FUNCTION BillingAccountsOwnersAddresses(p_ClientID integer)
+RETURNS TABLE (UnitAccountID integer, UnitID integer, GroupID integer, ClientID integer, AccountNumber varchar, Owner varchar, OwnerID integer,
+               Address varchar, IsCurrent boolean, AccountingHold boolean, Hold boolean, RentalClient boolean)
+LANGUAGE sql AS $$
+  SELECT * FROM LoadAccountsOwnersAddresses(p_ClientID);
+$$;
+
+-- AccountingRequest.Save: (@AccountingRequestID or 0, text, type, date, client, unit, unit account, AR transaction,
+-- transaction account, status, IsDeleted, UserID; @NewID read back) -> the request.
+CREATE OR REPLACE FUNCTION SaveAccountingRequest(p_AccountingRequestID integer, p_RequestText text, p_RequestType integer, p_RequestDate timestamp,
+                                                 p_ClientID integer, p_UnitID integer, p_UnitAccountID integer, p_ARTransactionID integer,
+                                                 p_TAcctID integer, p_Status integer, p_IsDeleted boolean, p_UserID integer)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE v_ID integer := COALESCE(p_AccountingRequestID, 0);
+BEGIN
+  IF v_ID > 0 THEN
+    UPDATE AccountingRequests SET RequestText = p_RequestText, RequestType = p_RequestType, RequestDate = p_RequestDate, ClientID = p_ClientID,
+           UnitID = p_UnitID, UnitAccountID = p_UnitAccountID, ARTransactionID = p_ARTransactionID, TAcctID = p_TAcctID, Status = p_Status,
+           IsDeleted = p_IsDeleted, ModifiedBy = p_UserID, LastModified = LOCALTIMESTAMP
+    WHERE AccountingRequestID = v_ID;
+  ELSE
+    INSERT INTO AccountingRequests (RequestText, RequestType, RequestDate, ClientID, UnitID, UnitAccountID, ARTransactionID, TAcctID, Status,
+                                    IsDeleted, CreatedBy, LastModified)
+    VALUES (p_RequestText, p_RequestType, p_RequestDate, p_ClientID, p_UnitID, p_UnitAccountID, p_ARTransactionID, p_TAcctID, p_Status,
+            p_IsDeleted, p_UserID, LOCALTIMESTAMP)
+    RETURNING AccountingRequestID INTO v_ID;
+  END IF;
+  RETURN QUERY SELECT v_ID;
+END $$;
+
+-- frmTransactionAccount, frmCreateNewDepositRegister, frmOtherDeposits...: "EXEC LoadPaymentGLAccounts clientID" -> the
+-- client's accounts that payments can be deposited to (bank-linked), with the name shown for each.
+CREATE OR REPLACE FUNCTION LoadPaymentGLAccounts(p_ClientID integer)
+RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar, AccountName varchar, AccountDisplayName varchar, BankID integer)
+LANGUAGE sql AS $$
+  SELECT a.AccountID, a.ClientID, a.AccountNumber::varchar, a.AccountName::varchar,
+         trim(concat_ws(' - ', NULLIF(a.AccountNumber::text, ''), a.AccountName))::varchar, COALESCE(a.BankID, 0)
+  FROM Accounts a
+  WHERE a.ClientID = p_ClientID AND COALESCE(a.IsBankLink, false) AND NOT COALESCE(a.IsDeleted, false) AND NOT COALESCE(a.Inactive, false)
+  ORDER BY a.AccountNumber;
+$$;
+
+-- Statements: "EXEC [GetValidationPostingCodesWithGroupAndTAcct]" -> for each group and each transaction account its
+-- client uses, the client's lockbox (validation) posting code and its LockboxCode.
+CREATE OR REPLACE FUNCTION GetValidationPostingCodesWithGroupAndTAcct()
+RETURNS TABLE (GroupID integer, ClientID integer, TAcctID integer, PostingCodeID integer, PostingCode varchar, LockboxCode varchar)
+LANGUAGE sql AS $$
+  SELECT g.GroupID, g.ClientID, l.TAcctID, pc.PostingCodeID, pc.PostingCode, pc.LockboxCode
+  FROM Groups g
+  JOIN LinkClientToTransactionAccount l ON l.ClientID = g.ClientID AND NOT COALESCE(l.IsDeleted, false)
+  JOIN LATERAL (SELECT p.* FROM PostingCodes p WHERE p.ClientID = g.ClientID AND p.LockBoxFlag AND NOT COALESCE(p.IsDeleted, false)
+                ORDER BY p.PostingCodeID LIMIT 1) pc ON true
+  WHERE NOT COALESCE(g.IsDeleted, false)
+  ORDER BY g.GroupID, l.TAcctID;
+$$;
+
+-- frmTransactionAccount (coupons): "EXEC [GetValidationPostingCodesWithGroupAndTAcctByGroup] groupID" -> the group's rows of the above.
+CREATE OR REPLACE FUNCTION GetValidationPostingCodesWithGroupAndTAcctByGroup(p_GroupID integer)
+RETURNS TABLE (GroupID integer, ClientID integer, TAcctID integer, PostingCodeID integer, PostingCode varchar, LockboxCode varchar)
+LANGUAGE sql AS $$
+  SELECT * FROM GetValidationPostingCodesWithGroupAndTAcct() v WHERE v.GroupID = p_GroupID;
+$$;
+
+-- frmAREntry (a rental home): "EXEC LoadRentalCostCenters clientID, groupID" -> the cost centers for the entry: the
+-- group's own cost center first, then the client's others.
+CREATE OR REPLACE FUNCTION LoadRentalCostCenters(p_ClientID integer, p_GroupID integer)
+RETURNS TABLE (CostCenterID integer, ClientID integer, CostCenterNumber varchar, CostCenterName varchar)
+LANGUAGE sql AS $$
+  SELECT c.CostCenterID, c.ClientID, c.CostCenterNumber::text::varchar, c.CostCenterName::varchar
+  FROM CostCenters c
+  WHERE c.ClientID = p_ClientID AND NOT COALESCE(c.IsDeleted, false)
+  ORDER BY (c.CostCenterID = (SELECT g.CostCenterID FROM Groups g WHERE g.GroupID = p_GroupID)) DESC NULLS LAST, c.CostCenterNumber;
+$$;
+
+-- frmBillingPreviewDX (posting): "EXEC GetOpenDepositAutomated clientID, accountID, userID, allowMultiple (1/0)" (scalar)
+-- -> the open deposit the billing's payments go to, opened when there is none (as GetOpenDepositID).
+CREATE OR REPLACE FUNCTION GetOpenDepositAutomated(p_ClientID integer, p_AccountID integer, p_UserID integer, p_AllowMultiple integer)
+RETURNS TABLE (DepositID integer) LANGUAGE sql AS $$
+  SELECT * FROM GetOpenDepositID(p_ClientID, p_AccountID, p_UserID, p_AllowMultiple);
+$$;
+
+-- frmBillingPreviewDX: "EXEC GetOwnerAccountUnitByUnitID unitID" -> the home's current account with its owners and address.
+CREATE OR REPLACE FUNCTION GetOwnerAccountUnitByUnitID(p_UnitID integer)
+RETURNS TABLE (OwnerID integer, OwnerName varchar, UnitAccountID integer, UnitAccountNumber varchar, UnitAddress varchar)
+LANGUAGE sql AS $$
+  SELECT 0, ua.OfficialDeedNames::varchar, ua.UnitAccountID, ua.AccountNumber::varchar, trim(concat_ws(' ', u.Address1, u.Address2))::varchar
+  FROM UnitAccounts ua JOIN Units u ON u.UnitID = ua.UnitID
+  WHERE ua.UnitID = p_UnitID AND COALESCE(ua.IsCurrent, false) AND NOT COALESCE(ua.IsDeleted, false)
+  ORDER BY ua.UnitAccountID DESC LIMIT 1;
+$$;
+
+-- frmRunStatements: "EXEC [GetStatementClientsPerBank] bankID, userID" -> the associations with an account at the bank
+-- or a statement definition for it.
+CREATE OR REPLACE FUNCTION GetStatementClientsPerBank(p_BankID integer, p_UserID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar)
+LANGUAGE sql AS $$
+  SELECT c.ClientID, c.ClientName::varchar FROM Clients c
+  WHERE NOT COALESCE(c.IsDeleted, false)
+    AND (EXISTS (SELECT 1 FROM Accounts a WHERE a.ClientID = c.ClientID AND a.BankID = p_BankID AND NOT COALESCE(a.IsDeleted, false))
+      OR EXISTS (SELECT 1 FROM StatementDefinitions d WHERE d.ClientID = c.ClientID AND d.BankID = p_BankID AND NOT COALESCE(d.IsDeleted, false)))
+  ORDER BY c.ClientName;
+$$;
+
+-- frmSELLATECTransactionAccount (voiding a central disbursing invoice): "EXEC [CheckForCDPayments] invoiceID" (scalar)
+-- -> how many payments were made on the invoice.
+CREATE OR REPLACE FUNCTION CheckForCDPayments(p_InvoiceID integer)
+RETURNS integer LANGUAGE sql AS $$
+  SELECT count(*)::integer FROM LinkInvoiceToPayment WHERE InvoiceID = p_InvoiceID AND NOT COALESCE(IsDeleted, false);
+$$;
+
+-- frmBillingRecord: "EXEC LoadAllUnitsFromClientID clientID" -> the client's homes with their group and billing values.
+CREATE OR REPLACE FUNCTION LoadAllUnitsFromClientID(p_ClientID integer)
+RETURNS TABLE (UnitID integer, GroupID integer, GroupName varchar, LotNumber varchar, Address1 varchar, Address2 varchar, UnitNumber varchar,
+               BillableSQFT integer, BillingValue numeric(28,12), RentalAmount numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT u.UnitID, u.GroupID, g.GroupName::varchar, u.LotNumber::varchar, u.Address1::varchar, u.Address2::varchar, u.UnitNumber::varchar,
+         COALESCE(u.BillableSQFT, 0)::integer, COALESCE(u.BillingValue, 0)::numeric(28,12), COALESCE(u.RentalAmount, 0)::numeric(19,4)
+  FROM Units u LEFT JOIN Groups g ON g.GroupID = u.GroupID
+  WHERE u.ClientID = p_ClientID AND NOT COALESCE(u.IsDeleted, false)
+  ORDER BY g.GroupName, u.LotNumber, u.UnitNumber, u.UnitID;
+$$;
