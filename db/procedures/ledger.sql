@@ -1082,3 +1082,36 @@ RETURNS TABLE (IntegrationPartnerID integer, CompanyName varchar, Visibility var
 LANGUAGE sql STABLE AS $$
   SELECT p.IntegrationPartnerID, p.CompanyName, p.Visibility FROM IntegrationPartners p ORDER BY p.CompanyName
 $$;
+
+
+-- association's current fiscal year (Clients.FYStartMonth).
+CREATE OR REPLACE FUNCTION LoadChartOfAccountsWithFY(ClientID integer)
+RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer,
+               AccountType varchar, DebitPositive boolean, AcctCategoryID integer, CategoryName varchar, DisplayOrder integer,
+               ParentID integer, Description text, IsBankLink boolean, BankID integer, BankAccountNumber varchar,
+               CheckNumberSeries integer, StartingCheckNumber integer, ACHAccount boolean, ACHCompanyIDString varchar,
+               ShowBankAddress boolean, ShowLocation boolean, ShowFractional boolean, ShowAccountName boolean,
+               UseName boolean, UseOther boolean, OtherName varchar, Reserve boolean, TransferToReserve boolean,
+               OverrideDigitalSignature boolean, ThresholdAmount numeric, BankAccountRequestID integer, Inactive boolean,
+               Balance numeric, FYBalance numeric)
+LANGUAGE sql STABLE AS $$
+  WITH fy AS (
+    SELECT make_date(CAST(extract(year FROM LOCALTIMESTAMP) AS integer) - CASE WHEN extract(month FROM LOCALTIMESTAMP) < c.FYStartMonth THEN 1 ELSE 0 END,
+                     greatest(c.FYStartMonth, 1), 1) AS FYStart
+    FROM Clients c WHERE c.ClientID = $1
+  )
+  SELECT a.AccountID, a.ClientID, a.AccountNumber, a.AccountName, a.AccountTypeID, t.AccountType, t.DebitPositive,
+         a.AcctCategoryID, cat.CategoryName, a.DisplayOrder, a.ParentID, a.Description, a.IsBankLink, a.BankID,
+         a.BankAccountNumber, a.CheckNumberSeries, a.StartingCheckNumber, a.ACHAccount, a.ACHCompanyIDString,
+         a.ShowBankAddress, a.ShowLocation, a.ShowFractional, a.ShowAccountName, a.UseName, a.UseOther, a.OtherName,
+         a.Reserve, a.TransferToReserve, a.OverrideDigitalSignature, a.ThresholdAmount, a.BankAccountRequestID, a.Inactive,
+         COALESCE(sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END), 0),
+         COALESCE(sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END) FILTER (WHERE g.PostingDate >= (SELECT FYStart FROM fy)), 0)
+  FROM Accounts a
+  LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+  LEFT JOIN AccountCategories cat ON cat.AcctCategoryID = a.AcctCategoryID
+  LEFT JOIN GeneralLedger g ON g.AccountID = a.AccountID AND NOT g.IsDeleted
+  WHERE a.ClientID = $1 AND NOT a.IsDeleted
+  GROUP BY a.AccountID, t.AccountTypeID, cat.AcctCategoryID, cat.CategoryName
+  ORDER BY a.DisplayOrder, a.AccountNumber
+$$;

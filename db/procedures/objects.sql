@@ -3405,3 +3405,41 @@ CREATE OR REPLACE FUNCTION IsBankUnion(p_AccountID integer) RETURNS TABLE (IsUni
 LANGUAGE sql STABLE AS $$
   SELECT coalesce((SELECT b.UseAdvancedIntegration = 4 FROM Accounts a JOIN Banks b ON b.BankID = a.BankID WHERE a.AccountID = $1), false)
 $$;
+
+
+-- CommonFunctions.GetBank (and the bank lists of the forms): "LoadBanks" -> every bank that is not deleted.
+CREATE OR REPLACE FUNCTION LoadBanks() RETURNS SETOF Banks
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Banks b WHERE NOT b.IsDeleted ORDER BY b.Name
+$$;
+
+-- their check and ACH settings (ACHCompanyID).
+CREATE OR REPLACE FUNCTION LoadBankAccountsForClientID(ClientID integer)
+RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer,
+               DisplayOrder integer, ParentID integer, Description text, BankID integer, BankAccountNumber varchar,
+               CheckNumberSeries integer, StartingCheckNumber integer, ACHAccount boolean, ShowBankAddress boolean,
+               ShowLocation boolean, ShowFractional boolean, ShowAccountName boolean, UseName boolean, UseOther boolean,
+               OtherName varchar, Reserve boolean, TransferToReserve boolean, ACHCompanyID varchar,
+               OverrideDigitalSignature boolean, ThresholdAmount numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.ClientID, a.AccountNumber, a.AccountName, a.AccountTypeID, a.DisplayOrder, a.ParentID, a.Description,
+         a.BankID, a.BankAccountNumber, a.CheckNumberSeries, a.StartingCheckNumber, a.ACHAccount, a.ShowBankAddress,
+         a.ShowLocation, a.ShowFractional, a.ShowAccountName, a.UseName, a.UseOther, a.OtherName, a.Reserve,
+         a.TransferToReserve, a.ACHCompanyIDString, a.OverrideDigitalSignature, a.ThresholdAmount
+  FROM Accounts a
+  WHERE a.ClientID = $1 AND a.BankID > 0 AND a.IsBankLink AND NOT a.IsDeleted
+  ORDER BY a.AccountNumber
+$$;
+
+-- Unit(uID) and UnitAccount.Unit: "EXEC LoadUnit <UnitID>" -> the unit's row.
+CREATE OR REPLACE FUNCTION LoadUnit(UnitID integer) RETURNS SETOF Units
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Units u WHERE u.UnitID = $1 AND NOT u.IsDeleted
+$$;
+
+-- account (the latest started first; the caller takes the first row).
+CREATE OR REPLACE FUNCTION LoadCurrentUnitAccount(UnitID integer) RETURNS SETOF UnitAccounts
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM UnitAccounts ua WHERE ua.UnitID = $1 AND ua.IsCurrent AND NOT ua.IsDeleted
+  ORDER BY ua.StartDate DESC NULLS LAST, ua.UnitAccountID DESC
+$$;
