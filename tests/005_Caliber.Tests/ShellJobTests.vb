@@ -53,23 +53,26 @@ Public Class ShellJobTests
         Return r
     End Function
 
-    ' The portfolio tree as ucAdmin docks it: the company's division, its association (inactive, so
-    ' shown once "Show Inactive Clients" is clicked) and the association's group; the group's homes
-    ' load through DataCore when the group is opened.
+    ' The portfolio tree as ucAdmin docks it (on a shown window, so the home dashboard loads): the
+    ' company's division with its association, the association kept directly under the company, each
+    ' with its group (both inactive, so shown once "Show Inactive Clients" is clicked); the group's
+    ' homes load through DataCore when the group is opened.
     <Fact>
     Public Sub PortfolioTree_LoadsDivisionsAssociationsGroupsAndHomes()
         Sta.Run(Sub()
                     Caliber.Globals.fMain = New Caliber.frmMain()
-                    Using tv As New Caliber.frmDXMainTreeView()
+                    Using tv As New Caliber.frmDXMainTreeView(), host As New Form()
                         tv.uAdmin = New Caliber.ucAdmin()
+                        host.Controls.Add(tv.uAdmin)
+                        host.Show()
                         GetType(Caliber.frmMain).GetProperty("mAdmin", Any).SetValue(Caliber.Globals.fMain, tv.uAdmin)
                         tv.LoadControl()
                         Dim tree = Field(Of DevExpress.XtraTreeList.TreeList)(tv, "tvMain")
                         Dim toggle = Field(Of DevExpress.XtraBars.BarButtonItem)(tv, "tsbShowHideInactiveClients")
                         If toggle.Caption = "Show Inactive Clients" Then Invoke(tv, "tsbShowHideInactiveClients_ItemClick", Nothing, Nothing)
-                        Assert.Equal({"0:Home", "1:North Region", "2:Willow Creek HOA", "3:Willow Lane"}, Captions(tree.Nodes))
+                        Assert.Equal({"0:Home", "1:Springfield Office", "2:Willow Creek HOA", "3:Willow Creek Homes", "1:Harbor View Rentals", "2:Harbor View Units"}, Captions(tree.Nodes))
                         Invoke(tv, "tsbShowHideInactiveClients_ItemClick", Nothing, Nothing)
-                        Assert.Equal({"0:Home", "1:North Region"}, Captions(tree.Nodes))
+                        Assert.Equal({"0:Home", "1:Springfield Office"}, Captions(tree.Nodes))
                         Invoke(tv, "tsbShowHideInactiveClients_ItemClick", Nothing, Nothing)
                         Dim g As Common_Objects.Group = CType(tree.Nodes(0).Nodes(0).Nodes(0).Nodes(0).Tag, Common_Objects.Group)
                         Assert.True(Caliber.Globals.gCore.Units.LoadStubs(g))
@@ -91,7 +94,7 @@ Public Class ShellJobTests
                         uc.LoadData()
                         uc.LoadDataGrid()
                         Dim gv = Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(uc, "gvMain")
-                        Assert.Equal(3, gv.RowCount)
+                        Assert.Equal(5, gv.RowCount)
                         Field(Of Control)(uc, "txtLastName").Text = "silv"
                         Assert.Equal(1, gv.RowCount)
                         Assert.Equal("WCH-0002", CStr(gv.GetDataRow(0)("AccountNumber")))
