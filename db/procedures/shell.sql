@@ -913,3 +913,129 @@ LANGUAGE sql STABLE AS $$
   SELECT s.ID, s.SearchTypeName, t.ID, t.CFDisplayName, t.CFDataType, NULL::integer, NULL::text, NULL::integer, NULL::integer
   FROM CFSearchTypes s JOIN CFTypes t ON t.CFSearchTypeID = s.ID AND NOT t.IsDeleted WHERE NOT s.IsDeleted ORDER BY s.SearchTypeName, t.CFDisplayName
 $$;
+
+-- ===== Homes, posting codes =====
+
+-- DataCore.Units.LoadFull (drive order, unit selection): "EXEC LoadFull_Units <GroupID>" -> the group's homes, whole rows (Unit(row)).
+CREATE OR REPLACE FUNCTION LoadFull_Units(GroupID integer) RETURNS SETOF UnitDetail
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM UnitDetail u WHERE u.GroupID = $1 AND NOT u.IsDeleted ORDER BY u.DriveOrder, u.LotNumber, u.UnitID
+$$;
+
+-- Functions.GetPostingCodeFromID and the posting screens: "EXEC LoadPostingCode <PostingCodeID>" -> the code's row.
+CREATE OR REPLACE FUNCTION LoadPostingCode(PostingCodeID integer) RETURNS SETOF PostingCodeDetail
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM PostingCodeDetail pc WHERE pc.PostingCodeID = $1
+$$;
+
+-- CaliberData.PostingCode.Save: SavePostingCode @PostingCodeID .. @UserID, @NewID out (last) adds or changes a posting code.
+CREATE OR REPLACE FUNCTION SavePostingCode(PostingCodeID integer, PostingCode varchar, LineItemDescription varchar, DescriptionOfUse text,
+  ACHFlag boolean, DebitGLAcctID integer, CreditGLAcctID integer, Type integer, CostCenterID integer, ClientID integer, Precedence integer,
+  LockboxFlag boolean, RentsReceivedType boolean, RentalMgmtFeeCalculation boolean, LockboxCode varchar, AutoApplyFlag boolean,
+  SystemHidden boolean, PaymentPostingCodeID integer, ApplicationPrecedence integer, AvoidApTransactions integer, UserID integer,
+  OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE($1, 0) > 0 THEN
+    UPDATE PostingCodes p SET PostingCode = $2, LineItemDescription = $3, DescriptionOfUse = $4, ACHFlag = $5, DebitGLAcctID = $6,
+      CreditGLAcctID = $7, Type = $8, CostCenterID = $9, ClientID = $10, Precedence = $11, LockboxFlag = $12, RentsReceivedType = $13,
+      RentalMgmtFeeCalculation = $14, LockboxCode = $15, AutoApplyFlag = $16, SystemHidden = $17, PaymentPostingCodeID = $18,
+      ApplicationPrecedence = $19, AvoidApTransactions = COALESCE($20, 0) <> 0, ModifiedBy = $21, LastModified = now()
+    WHERE p.PostingCodeID = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO PostingCodes (PostingCode, LineItemDescription, DescriptionOfUse, ACHFlag, DebitGLAcctID, CreditGLAcctID, Type, CostCenterID,
+      ClientID, Precedence, LockboxFlag, RentsReceivedType, RentalMgmtFeeCalculation, LockboxCode, AutoApplyFlag, SystemHidden,
+      PaymentPostingCodeID, ApplicationPrecedence, AvoidApTransactions, CreatedBy, LastModified)
+    VALUES ($2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, $14, $15, $16, $17, $18, $19, COALESCE($20, 0) <> 0, $21, now())
+    RETURNING PostingCodes.PostingCodeID INTO NewID;
+  END IF;
+END $$;
+
+-- CaliberData.PostingCode.Save: "EXEC CPG_SetPostingCode <PostingCodeID>, <PaymentGateway>" marks the code for the payment gateway.
+CREATE OR REPLACE FUNCTION CPG_SetPostingCode(PostingCodeID integer, PaymentGateway boolean) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE PostingCodes p SET PaymentGateway = COALESCE($2, false) WHERE p.PostingCodeID = $1
+$$;
+
+-- ===== Demo data, field codes =====
+
+-- frmEditDemoData / frmLayoutObjectEditor / frmTemplatesCE: "EXEC LoadFieldCodes <Type>" -> the field codes of one use
+-- (0 violation, 1 work order, 2 delinquency, 3 miscellaneous, 4 architectural), all of them for -1.
+CREATE OR REPLACE FUNCTION LoadFieldCodes(Type integer) RETURNS SETOF FieldCodes
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM FieldCodes f WHERE NOT f.IsDeleted AND CASE $1 WHEN 0 THEN f.Violation WHEN 1 THEN f.WorkOrder WHEN 2 THEN f.Delinquency
+    WHEN 3 THEN f.Miscellaneous WHEN 4 THEN f.Architectural ELSE true END
+  ORDER BY f.Code
+$$;
+
+-- frmEditDemoData: "EXEC UpdateFieldCode <DemoData>, <ID>" keeps the code's new demo value.
+CREATE OR REPLACE FUNCTION UpdateFieldCode(DemoData text, ID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE FieldCodes f SET DemoData = $1 WHERE f.FieldCodeID = $2
+$$;
+
+-- ===== Mail matrix =====
+
+-- MailingMatrixSetting.Save / MailingMatrixItem.Save: SaveMailingMatrixSetting @MailingMatrixID, @Mail, @Email, @UserType, @RefID,
+-- @UserID keeps one user's choice for one kind of correspondence (RefID -1: the item's own default).
+CREATE OR REPLACE FUNCTION SaveMailingMatrixSetting(MailingMatrixID integer, Mail boolean, Email boolean, UserType integer, RefID integer,
+  UserID integer) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE MailingMatrixSettings s SET Mail = $2, Email = $3, ModifiedBy = $6, LastModified = now()
+  WHERE s.MailingMatrixID = $1 AND s.UserType = $4 AND s.RefID = $5;
+  IF NOT FOUND THEN
+    INSERT INTO MailingMatrixSettings (MailingMatrixID, Mail, Email, UserType, RefID, ModifiedBy, LastModified) VALUES ($1, $2, $3, $4, $5, $6, now());
+  END IF;
+END $$;
+
+-- frmMMResetTool: [ResetMailMatrixToDefaults] @ClientID, @MailingMatrixID, @Ownership (0 all, 1 owners, 2 non owners), @UserRefID
+-- sets the client's homeowner contacts' choice for that correspondence to the defaults of their kind (ContactMailMatrixDefaults:
+-- 1 primary owner, 2 owner, 3 non owner), or to the item's own default where none is kept.
+CREATE OR REPLACE FUNCTION ResetMailMatrixToDefaults(ClientID integer, MailingMatrixID integer, Ownership integer, UserRefID integer) RETURNS void
+LANGUAGE plpgsql AS $$
+DECLARE r record; v_mask integer;
+BEGIN
+  FOR r IN SELECT l.ContactID, bool_or(l.IsPrimary AND l.IsOwner) AS prim, bool_or(l.IsOwner) AS own
+           FROM LinkContactToUnitAccount l JOIN UnitAccounts a ON a.UnitAccountID = l.UnitAccountID
+           WHERE a.ClientID = $1 AND NOT a.IsDeleted AND NOT l.IsDeleted GROUP BY l.ContactID LOOP
+    CONTINUE WHEN ($3 = 1 AND NOT r.own) OR ($3 = 2 AND r.own);
+    SELECT COALESCE((SELECT d.DefaultBitMask FROM ContactMailMatrixDefaults d WHERE d.CorrespondenceTypeID = $2
+                       AND d.ContactType = CASE WHEN r.prim THEN 1 WHEN r.own THEN 2 ELSE 3 END ORDER BY d.ID LIMIT 1),
+                    (SELECT i.DefaultBitMask FROM MailingMatrixItems i WHERE i.MailingMatrixID = $2), 0) INTO v_mask;
+    PERFORM SaveMailingMatrixSetting($2, (v_mask & 1) <> 0, (v_mask & 2) <> 0, 0, r.ContactID, $4);
+  END LOOP;
+END $$;
+
+-- frmPhoneEmailTool: "EXEC [SetPhoneEmailOptions] <ClientID>, <0 phone | 1 email>, <Action>, <PhoneTypeID>, <Ownership>, <UserRefID>" on the
+-- client's homeowner contacts (Ownership 0 all, 1 owners, 2 non owners). Phones: 0 makes the contact's phone of that type its primary
+-- one, 1 clears primary on phones of that type. E-mails: 2 makes the first address primary, 3 clears primary, 4 / 5 set / clear the
+-- addresses' use in the mail matrix.
+CREATE OR REPLACE FUNCTION SetPhoneEmailOptions(ClientID integer, Kind integer, Action integer, TypeID integer, Ownership integer, UserRefID integer)
+RETURNS void
+LANGUAGE plpgsql AS $$
+DECLARE v_ids integer[];
+BEGIN
+  SELECT array_agg(x.ContactID) INTO v_ids FROM (
+    SELECT l.ContactID, bool_or(l.IsOwner) AS own FROM LinkContactToUnitAccount l JOIN UnitAccounts a ON a.UnitAccountID = l.UnitAccountID
+    WHERE a.ClientID = $1 AND NOT a.IsDeleted AND NOT l.IsDeleted GROUP BY l.ContactID) x
+  WHERE $5 = 0 OR ($5 = 1 AND x.own) OR ($5 = 2 AND NOT x.own);
+  IF v_ids IS NULL THEN RETURN; END IF;
+  IF $2 = 0 THEN
+    IF $3 = 0 THEN
+      UPDATE Phones p SET IsPrimary = (p.PhoneTypeID = $4)
+      WHERE p.RefType = 24 AND p.RefID = ANY (v_ids) AND NOT p.IsDeleted
+        AND EXISTS (SELECT 1 FROM Phones q WHERE q.RefType = 24 AND q.RefID = p.RefID AND q.PhoneTypeID = $4 AND NOT q.IsDeleted);
+    ELSE
+      UPDATE Phones p SET IsPrimary = false WHERE p.RefType = 24 AND p.RefID = ANY (v_ids) AND p.PhoneTypeID = $4 AND NOT p.IsDeleted;
+    END IF;
+  ELSIF $3 = 2 THEN
+    UPDATE Emails e SET IsPrimary = (e.EmailID = (SELECT min(f.EmailID) FROM Emails f WHERE f.RefType = 24 AND f.RefID = e.RefID AND NOT f.IsDeleted))
+    WHERE e.RefType = 24 AND e.RefID = ANY (v_ids) AND NOT e.IsDeleted AND NOT EXISTS (SELECT 1 FROM Emails f WHERE f.RefType = 24 AND f.RefID = e.RefID AND f.IsPrimary AND NOT f.IsDeleted);
+  ELSIF $3 IN (3, 4, 5) THEN
+    UPDATE Emails e SET IsPrimary = CASE WHEN $3 = 3 THEN false ELSE e.IsPrimary END,
+      UseInMailMatrix = CASE $3 WHEN 4 THEN true WHEN 5 THEN false ELSE e.UseInMailMatrix END
+    WHERE e.RefType = 24 AND e.RefID = ANY (v_ids) AND NOT e.IsDeleted;
+  END IF;
+END $$;
