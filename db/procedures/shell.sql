@@ -1039,3 +1039,157 @@ BEGIN
     WHERE e.RefType = 24 AND e.RefID = ANY (v_ids) AND NOT e.IsDeleted;
   END IF;
 END $$;
+
+-- ===== Web site settings: folders, documents, links =====
+
+-- frmCaliberWebClient / frmCaliberWebMaster: "EXEC CaliberWeb_LoadLinkNodes <ClientID>" -> the link folders (HierarchyType 1) as
+-- the client shows them (its own order, showing and security; IsGlobal for the master folders); with 0, the master folders.
+CREATE OR REPLACE FUNCTION CaliberWeb_LoadLinkNodes(ClientID integer)
+RETURNS TABLE (IsGlobal boolean, CategoryID integer, ClientID integer, HierarchyType integer, ParentID integer, CategoryType integer, CategoryName varchar,
+  DisplayOrder integer, Show boolean, AuthType integer)
+LANGUAGE sql STABLE AS $$
+  SELECT h.ClientID = 0, h.CategoryID, h.ClientID, h.HierarchyType, h.ParentID, h.CategoryType, h.CategoryName::varchar, e.DisplayOrder, e.Show, e.AuthType
+  FROM CaliberWebHierarchy_ClientExceptions e JOIN CaliberWebHierarchy h ON h.CategoryID = e.CategoryID
+  WHERE $1 <> 0 AND e.ClientID = $1 AND h.HierarchyType = 1
+  UNION ALL
+  SELECT true, h.CategoryID, h.ClientID, h.HierarchyType, h.ParentID, h.CategoryType, h.CategoryName::varchar, h.DisplayOrder, h.Show, h.AuthType
+  FROM CaliberWebHierarchy h WHERE $1 = 0 AND h.ClientID = 0 AND h.HierarchyType = 1
+  ORDER BY 8, 2
+$$;
+
+-- frmCaliberWebClient: "EXEC CaliberWeb_LoadWebLinks <ClientID>, <CategoryID>" -> the folder's links (the client's own and the
+-- master ones), in order.
+CREATE OR REPLACE FUNCTION CaliberWeb_LoadWebLinks(ClientID integer, CategoryID integer) RETURNS SETOF WebLinks
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM WebLinks l WHERE l.CategoryID = $2 AND (l.ClientID = $1 OR COALESCE(l.ClientID, 0) = 0) AND NOT COALESCE(l.IsDeleted, false)
+  ORDER BY l.DisplayOrder, l.WebLinkID
+$$;
+
+-- frmCaliberWebClient / Wizard / Master: "EXEC CaliberWeb_LoadDocs <ClientID>, <CategoryID>" -> the documents filed in the folder
+-- for the client (0: the master documents): DocTitle, DocType, DocSize, UploadDate, AddedBy, Web, Resale and the filing.
+CREATE OR REPLACE FUNCTION CaliberWeb_LoadDocs(ClientID integer, CategoryID integer)
+RETURNS TABLE (WebDocID integer, DocID integer, ClientID integer, CategoryID integer, DocTitle varchar, DocType integer, DocSize integer,
+  UploadDate timestamp, AddedBy varchar, Web boolean, Resale boolean, AuthType integer, DisplayOrder integer)
+LANGUAGE sql STABLE AS $$
+  SELECT w.WebDocID, w.DocID, w.ClientID, w.CategoryID, d.DocTitle::varchar, d.DocType, COALESCE(length(d.DocBLOB), 0), d.UploadDate, d.AddedBy::varchar,
+    w.Web, w.Resale, w.AuthType, w.DisplayOrder
+  FROM WebDocs w JOIN Documents d ON d.DocumentID = w.DocID AND NOT d.IsDeleted
+  WHERE COALESCE(w.ClientID, 0) = $1 AND w.CategoryID = $2 AND NOT w.IsDeleted
+  ORDER BY w.DisplayOrder, d.DocTitle
+$$;
+
+-- frmCaliberWebClient / Master (a folder cut and dropped): "EXEC CaliberWebHierarchy_AdjustDisplayOrder <ParentID>, <CategoryID>,
+-- <NewOrder>, <UserID>" files the folder under its new parent at that place and numbers the parent's folders again.
+CREATE OR REPLACE FUNCTION CaliberWebHierarchy_AdjustDisplayOrder(ParentID integer, CategoryID integer, NewOrder integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE CaliberWebHierarchy h SET ParentID = $1, DisplayOrder = $3, LastModified = now(), ModifiedBy = $4 WHERE h.CategoryID = $2;
+  UPDATE CaliberWebHierarchy h SET DisplayOrder = o.n
+  FROM (SELECT x.CategoryID, row_number() OVER (ORDER BY x.DisplayOrder, x.CategoryID <> $2, x.CategoryID) - 1 AS n
+        FROM CaliberWebHierarchy x WHERE x.ParentID = $1) o
+  WHERE h.CategoryID = o.CategoryID;
+$$;
+
+-- frmCaliberWebClient / Wizard: "EXEC ReCalcDisplayOrdersForCaliberWebHierarchyAndFiles <CategoryID>, <ClientID>" numbers the folder's
+-- sub folders (the client's order of them) and its documents for the client again, from 0.
+CREATE OR REPLACE FUNCTION ReCalcDisplayOrdersForCaliberWebHierarchyAndFiles(CategoryID integer, ClientID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE CaliberWebHierarchy_ClientExceptions e SET DisplayOrder = o.n
+  FROM (SELECT x.ID, row_number() OVER (ORDER BY x.DisplayOrder, x.ID) - 1 AS n FROM CaliberWebHierarchy_ClientExceptions x
+        JOIN CaliberWebHierarchy h ON h.CategoryID = x.CategoryID WHERE h.ParentID = $1 AND x.ClientID = $2) o
+  WHERE e.ID = o.ID;
+  UPDATE CaliberWebHierarchy h SET DisplayOrder = o.n
+  FROM (SELECT x.CategoryID, row_number() OVER (ORDER BY x.DisplayOrder, x.CategoryID) - 1 AS n FROM CaliberWebHierarchy x
+        WHERE x.ParentID = $1 AND x.ClientID = $2) o
+  WHERE h.CategoryID = o.CategoryID;
+  UPDATE WebDocs w SET DisplayOrder = o.n
+  FROM (SELECT x.WebDocID, row_number() OVER (ORDER BY x.DisplayOrder, x.WebDocID) - 1 AS n FROM WebDocs x
+        WHERE x.CategoryID = $1 AND COALESCE(x.ClientID, 0) = $2 AND NOT x.IsDeleted) o
+  WHERE w.WebDocID = o.WebDocID;
+$$;
+
+-- frmCaliberWebClient / Wizard / Master: "EXEC DeleteCaliberWebDocumentFolder <CategoryID>, <HierarchyType>, <UserID>" removes the folder
+-- and every folder under it, their client settings, and takes the documents (links) filed in them off the web site.
+CREATE OR REPLACE FUNCTION DeleteCaliberWebDocumentFolder(CategoryID integer, HierarchyType integer, UserID integer) RETURNS void
+LANGUAGE plpgsql AS $$
+DECLARE v_ids integer[];
+BEGIN
+  WITH RECURSIVE t(CategoryID, Depth) AS (SELECT $1, 0 UNION ALL
+    SELECT h.CategoryID, t.Depth + 1 FROM CaliberWebHierarchy h JOIN t ON h.ParentID = t.CategoryID WHERE t.Depth < 50)
+  SELECT array_agg(DISTINCT t.CategoryID) INTO v_ids FROM t;
+  IF $2 = 1 THEN
+    UPDATE WebLinks l SET IsDeleted = true, ModifiedBy = $3, LastModified = now() WHERE l.CategoryID = ANY (v_ids);
+  ELSE
+    UPDATE WebDocs w SET IsDeleted = true WHERE w.CategoryID = ANY (v_ids);
+  END IF;
+  DELETE FROM CaliberWebHierarchy_ClientExceptions e WHERE e.CategoryID = ANY (v_ids);
+  DELETE FROM CaliberWebHierarchy h WHERE h.CategoryID = ANY (v_ids);
+END $$;
+
+-- frmCaliberWebClient / Master (a document dropped into a folder): "EXEC [UpdateWebDocCategoryID] <WebDocID>, <CategoryID>" files it there.
+CREATE OR REPLACE FUNCTION UpdateWebDocCategoryID(WebDocID integer, CategoryID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE WebDocs w SET CategoryID = $2 WHERE w.WebDocID = $1
+$$;
+
+-- frmCaliberWebClient / Master: "EXEC [GetSingleWebDocByID] <WebDocID>" -> the filing: ClientID, DocID, AuthType, Web, Resale.
+CREATE OR REPLACE FUNCTION GetSingleWebDocByID(WebDocID integer) RETURNS SETOF WebDocs
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM WebDocs w WHERE w.WebDocID = $1
+$$;
+
+-- frmCaliberWebClient / Master (a document copied into a folder): "EXEC [CreateWebDocCopy] <ClientID>, <DocID>, <CategoryID>, <AuthType>,
+-- <Web>, <Resale>, <DisplayOrder>, <UserID>" files the document in the folder too.
+CREATE OR REPLACE FUNCTION CreateWebDocCopy(ClientID integer, DocID integer, CategoryID integer, AuthType integer, Web boolean, Resale boolean,
+  DisplayOrder integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO WebDocs (ClientID, DocID, CategoryID, AuthType, Web, Resale, DisplayOrder, CreatedBy) VALUES ($1, $2, $3, $4, $5, $6, $7, $8)
+$$;
+
+-- frmCaliberWebClient.2 / CaliberWebSettingsWizardHelper: "EXEC SyncCaliberWebGlobalNodesWithClient <ClientID>" gives the client its own
+-- settings (order, showing, security) for each master folder it doesn't have yet.
+CREATE OR REPLACE FUNCTION SyncCaliberWebGlobalNodesWithClient(ClientID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO CaliberWebHierarchy_ClientExceptions (CategoryID, ClientID, DisplayOrder, Show, AuthType)
+  SELECT h.CategoryID, $1, h.DisplayOrder, h.Show, h.AuthType FROM CaliberWebHierarchy h
+  WHERE h.ClientID = 0 AND NOT EXISTS (SELECT 1 FROM CaliberWebHierarchy_ClientExceptions e WHERE e.CategoryID = h.CategoryID AND e.ClientID = $1)
+$$;
+
+-- frmCaliberWebMaster: "EXEC SyncCaliberWebGlobalNodesWithAllActiveClients" does the same for every active client on the web site.
+CREATE OR REPLACE FUNCTION SyncCaliberWebGlobalNodesWithAllActiveClients() RETURNS void
+LANGUAGE sql AS $$
+  SELECT SyncCaliberWebGlobalNodesWithClient(c.ClientID) FROM Clients c WHERE NOT c.IsDeleted AND NOT COALESCE(c.Inactive, false) AND COALESCE(c.UseCaliberWeb, false);
+$$;
+
+-- frmCaliberWebClientWizard / Master: "EXEC SetClientCaliberWebProvider <ProviderID>, <ClientID>": 0 removes the client's provider,
+-- another id sets it.
+CREATE OR REPLACE FUNCTION SetClientCaliberWebProvider(ProviderID integer, ClientID integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM ClientCaliberWebProviders p WHERE p.ClientID = $2 AND ($1 = 0 OR p.ProviderID = $1);
+  INSERT INTO ClientCaliberWebProviders (ClientID, ProviderID) SELECT $2, $1 WHERE $1 <> 0;
+$$;
+
+-- CaliberWebSettingsWizardHelper: [LoadCaliberPortalSettingsPaymentProviders] @ListOfIDs (ids joined by commas) -> ProviderID, ProviderName.
+CREATE OR REPLACE FUNCTION LoadCaliberPortalSettingsPaymentProviders(ListOfIDs varchar) RETURNS SETOF CaliberWebPaymentProviders
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM CaliberWebPaymentProviders p
+  WHERE p.ProviderID::text = ANY (SELECT trim(x) FROM unnest(string_to_array(COALESCE($1, ''), ',')) x) ORDER BY p.ProviderName
+$$;
+
+-- frmCaliberWebInvoiceSettings (type 0) / frmCaliberWebMaster (type 1): LoadCustomNote @Type -> the note (a scalar).
+CREATE OR REPLACE FUNCTION LoadCustomNote(Type integer) RETURNS TABLE (CustomNote text)
+LANGUAGE sql STABLE AS $$
+  SELECT n.CustomNote FROM CustomNotes n WHERE n.Type = $1
+$$;
+
+-- SaveCustomNote @Type, @CustomNote keeps the note.
+CREATE OR REPLACE FUNCTION SaveCustomNote(Type integer, CustomNote text) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO CustomNotes (Type, CustomNote) VALUES ($1, $2) ON CONFLICT (Type) DO UPDATE SET CustomNote = EXCLUDED.CustomNote
+$$;
+
+-- The program's contact and client contact groups: "EXEC LoadClientContactGroups <ClientID>, <DivisionID>" -> the client's groups and
+-- the company's own (ClientID 0), GroupID, GroupName ...
+CREATE OR REPLACE FUNCTION LoadClientContactGroups(ClientID integer, DivisionID integer) RETURNS SETOF ContactGroups
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ContactGroups g WHERE NOT g.IsDeleted AND (g.ClientID = $1 OR COALESCE(g.ClientID, 0) = 0) ORDER BY g.GroupName
+$$;

@@ -14,3 +14,52 @@ ALTER TABLE FieldCodes ADD COLUMN IF NOT EXISTS Delinquency boolean NOT NULL DEF
 ALTER TABLE FieldCodes ADD COLUMN IF NOT EXISTS Architectural boolean NOT NULL DEFAULT false;
 ALTER TABLE FieldCodes ADD COLUMN IF NOT EXISTS Miscellaneous boolean NOT NULL DEFAULT false;
 ALTER TABLE FieldCodes ADD COLUMN IF NOT EXISTS EscrowDocs boolean NOT NULL DEFAULT false;
+
+-- The web site's folders as the program's own SQL writes them: a client's own folders (ClientID,
+-- 0 for the master set), documents (HierarchyType 0) or links (1), and who changed them.
+ALTER TABLE CaliberWebHierarchy ADD COLUMN IF NOT EXISTS ClientID integer NOT NULL DEFAULT 0;
+ALTER TABLE CaliberWebHierarchy ADD COLUMN IF NOT EXISTS HierarchyType integer NOT NULL DEFAULT 0;
+ALTER TABLE CaliberWebHierarchy ADD COLUMN IF NOT EXISTS LastModified timestamp;
+ALTER TABLE CaliberWebHierarchy ADD COLUMN IF NOT EXISTS ModifiedBy integer;
+
+-- A document filed in a web folder: its security, whether it shows on the web site and in resale
+-- documents, and its place in the folder (WebDocs stands in 9-work-queues-columns.sql, loaded after
+-- this file; the same CREATE here only lets these columns come first).
+CREATE TABLE IF NOT EXISTS WebDocs (WebDocID serial PRIMARY KEY);
+ALTER TABLE WebDocs ADD COLUMN IF NOT EXISTS AuthType integer NOT NULL DEFAULT 0;
+ALTER TABLE WebDocs ADD COLUMN IF NOT EXISTS Web boolean NOT NULL DEFAULT true;
+ALTER TABLE WebDocs ADD COLUMN IF NOT EXISTS Resale boolean NOT NULL DEFAULT false;
+ALTER TABLE WebDocs ADD COLUMN IF NOT EXISTS DisplayOrder integer NOT NULL DEFAULT 0;
+ALTER TABLE WebDocs ADD COLUMN IF NOT EXISTS CreatedBy integer;
+
+-- The payment provider a client's web site uses (frmCaliberWebClientWizard, frmCaliberWebMaster).
+CREATE TABLE IF NOT EXISTS ClientCaliberWebProviders (
+  ID serial PRIMARY KEY,
+  ClientID integer NOT NULL,
+  ProviderID integer NOT NULL
+);
+
+-- The notes the web site shows (frmCaliberWebInvoiceSettings type 0, the failed registration
+-- message of frmCaliberWebMaster type 1).
+CREATE TABLE IF NOT EXISTS CustomNotes (
+  Type integer PRIMARY KEY,
+  CustomNote text
+);
+
+-- The directory's settings (UtilityClasses.Directory.DirectorySetting): which fields a client's
+-- contact and client contact directories show.
+CREATE TABLE IF NOT EXISTS DirectorySettings (
+  SettingsID serial PRIMARY KEY,
+  SettingsLevel integer NOT NULL DEFAULT 0,
+  Type integer NOT NULL DEFAULT 0,
+  RefID integer NOT NULL DEFAULT 0,
+  ClientID integer NOT NULL DEFAULT 0,
+  NameEnabled boolean NOT NULL DEFAULT false,
+  MailingAddressEnabled boolean NOT NULL DEFAULT false,
+  UnitAddressEnabled boolean NOT NULL DEFAULT false,
+  EmailEnabled boolean NOT NULL DEFAULT false,
+  PhoneNumberEnabled boolean NOT NULL DEFAULT false,
+  PhotoEnabled boolean NOT NULL DEFAULT false,
+  ModifiedBy integer, LastModified timestamp,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
