@@ -1193,3 +1193,141 @@ CREATE OR REPLACE FUNCTION LoadClientContactGroups(ClientID integer, DivisionID 
 LANGUAGE sql STABLE AS $$
   SELECT * FROM ContactGroups g WHERE NOT g.IsDeleted AND (g.ClientID = $1 OR COALESCE(g.ClientID, 0) = 0) ORDER BY g.GroupName
 $$;
+
+-- ===== Web site logins of homeowner contacts =====
+
+-- The user name a contact's person (1 or 2) gets: first initial and last name, lower case, made unique among the logins with a number.
+CREATE OR REPLACE FUNCTION shell_contact_username(ContactID integer, Person integer) RETURNS varchar
+LANGUAGE plpgsql STABLE AS $$
+DECLARE base varchar; n integer := 1; v varchar;
+BEGIN
+  SELECT lower(regexp_replace(left(COALESCE(CASE WHEN $2 = 2 THEN c.FirstName2 ELSE COALESCE(c.FirstName1, c.FirstName) END, ''), 1)
+           || COALESCE(CASE WHEN $2 = 2 THEN c.LastName2 ELSE COALESCE(c.LastName1, c.LastName) END, ''), '[^A-Za-z0-9]', '', 'g'))
+  INTO base FROM Contacts c WHERE c.ContactID = $1;
+  IF COALESCE(base, '') = '' THEN base := 'contact' || $1; END IF;
+  v := base;
+  WHILE EXISTS (SELECT 1 FROM Logins l WHERE lower(l.Username) = v AND NOT l.IsDeleted AND NOT (l.UserType = 24 AND l.RefID = $1)) LOOP
+    v := base || n; n := n + 1;
+  END LOOP;
+  RETURN v;
+END $$;
+
+-- Functions.GenerateUIDPasswordForContact: "EXEC GenerateUIDPWDForContact <ContactID>, <Person1or2>" -> Username, Password (plain; the program
+-- encrypts it) for the contact's first or second person.
+CREATE OR REPLACE FUNCTION GenerateUIDPWDForContact(ContactID integer, Person1or2 integer) RETURNS TABLE (Username varchar, Password varchar)
+LANGUAGE sql VOLATILE AS $$
+  SELECT shell_contact_username(c.ContactID, $2), substr(md5(random()::text || clock_timestamp()::text), 1, 8)::varchar
+  FROM Contacts c WHERE c.ContactID = $1
+$$;
+
+-- frmCaliberWebClient / frmCaliberWebSettings: "EXEC GetContactsWithoutUIDPWDs <ClientID>" -> the client's homeowner contacts that have no web
+-- site login yet, each with a user name and a password (plain) to give it: ContactID, Username, Password, LoginID.
+CREATE OR REPLACE FUNCTION GetContactsWithoutUIDPWDs(ClientID integer) RETURNS TABLE (ContactID integer, Username varchar, Password varchar, LoginID integer)
+LANGUAGE sql VOLATILE AS $$
+  SELECT c.ContactID, shell_contact_username(c.ContactID, 1), substr(md5(random()::text || c.ContactID || clock_timestamp()::text), 1, 8)::varchar, 0
+  FROM Contacts c
+  WHERE NOT c.IsDeleted AND COALESCE(c.LoginID1, 0) = 0
+    AND EXISTS (SELECT 1 FROM LinkContactToUnitAccount l JOIN UnitAccounts a ON a.UnitAccountID = l.UnitAccountID
+                WHERE l.ContactID = c.ContactID AND a.ClientID = $1 AND NOT l.IsDeleted AND NOT a.IsDeleted)
+  ORDER BY c.ContactID
+$$;
+
+-- frmCaliberWebClient / frmCaliberWebSettings / ucDXContact: SetContactLogin @ContactID, @Username, @Password (encrypted) gives the contact's
+-- first person its web site login (or changes it) -> LoginID.
+CREATE OR REPLACE FUNCTION SetContactLogin(ContactID integer, Username varchar, Password varchar) RETURNS TABLE (LoginID integer)
+LANGUAGE plpgsql AS $$
+DECLARE id integer;
+BEGIN
+  SELECT l.LoginID INTO id FROM Contacts c JOIN Logins l ON l.LoginID = c.LoginID1 AND NOT l.IsDeleted WHERE c.ContactID = $1;
+  IF id IS NULL THEN
+    INSERT INTO Logins (Username, Password, UserType, RefID) VALUES ($2, $3, 24, $1) RETURNING Logins.LoginID INTO id;
+  ELSE
+    UPDATE Logins l SET Username = $2, Password = $3 WHERE l.LoginID = id;
+  END IF;
+  UPDATE Contacts c SET LoginID1 = id, LastModified = LOCALTIMESTAMP WHERE c.ContactID = $1;
+  RETURN QUERY SELECT id;
+END $$;
+
+-- frmCaliberWebClient / frmCaliberWebSettings (overwrite passwords): "EXEC DIAG_GetAllLoginsForClientID <ClientID>" -> the web site logins
+-- of the client's homeowner contacts, each with a new password (plain): LoginID, Username, Password.
+CREATE OR REPLACE FUNCTION DIAG_GetAllLoginsForClientID(ClientID integer) RETURNS TABLE (LoginID integer, Username varchar, Password varchar, OldPassword varchar)
+LANGUAGE sql VOLATILE AS $$
+  SELECT DISTINCT ON (g.LoginID) g.LoginID, g.Username, substr(md5(random()::text || g.LoginID || clock_timestamp()::text), 1, 8)::varchar, g.Password
+  FROM Logins g JOIN Contacts c ON c.ContactID = g.RefID AND g.UserType = 24 AND g.LoginID IN (c.LoginID1, c.LoginID2)
+  JOIN LinkContactToUnitAccount l ON l.ContactID = c.ContactID AND NOT l.IsDeleted
+  JOIN UnitAccounts a ON a.UnitAccountID = l.UnitAccountID AND a.ClientID = $1 AND NOT a.IsDeleted
+  WHERE NOT g.IsDeleted ORDER BY g.LoginID
+$$;
+
+-- "EXEC DIAG_GetLoginsWithBlankPasswords <ClientID>" -> the same for the logins that have a user name but no password.
+CREATE OR REPLACE FUNCTION DIAG_GetLoginsWithBlankPasswords(ClientID integer) RETURNS TABLE (LoginID integer, Username varchar, Password varchar, OldPassword varchar)
+LANGUAGE sql VOLATILE AS $$
+  SELECT * FROM DIAG_GetAllLoginsForClientID($1) x WHERE COALESCE(x.Username, '') <> '' AND COALESCE(x.OldPassword, '') = ''
+$$;
+
+-- ===== Directory =====
+
+-- frmCaliberWebClient / Master: "EXEC LoadDirectoryListingOptions <ClientID>, <ListingObjectType 24|25>, <ClientContactGroupID>" -> the
+-- client's directory options for contacts (24) or a client contact group (25); the master ones (ClientID 0) where it has none.
+CREATE OR REPLACE FUNCTION LoadDirectoryListingOptions(ClientID integer, ListingObjectType integer, ClientContactGroupID integer)
+RETURNS SETOF DirectoryListingOptions
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM DirectoryListingOptions o
+  WHERE NOT COALESCE(o.IsDeleted, false) AND o.ListingObjectType = $2 AND COALESCE(o.ClientContactGroupID, 0) = $3
+    AND o.ClientID = COALESCE((SELECT x.ClientID FROM DirectoryListingOptions x WHERE x.ClientID = $1 AND x.ListingObjectType = $2
+                                 AND COALESCE(x.ClientContactGroupID, 0) = $3 AND NOT COALESCE(x.IsDeleted, false) LIMIT 1), 0)
+  ORDER BY o.OptionID
+$$;
+
+-- frmCaliberWebClient (reset to master): "EXEC DeleteDirectoryListingsForClient <ClientID>, <UserID>" drops the client's own options.
+CREATE OR REPLACE FUNCTION DeleteDirectoryListingsForClient(ClientID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE DirectoryListingOptions o SET IsDeleted = true WHERE o.ClientID = $1 AND $1 <> 0
+$$;
+
+-- frmCaliberWebClient: "EXEC API2_GetDirectoryListing <ClientID>, <24 contacts | 25 client contacts>, <GroupID>, <Options>" -> the directory
+-- as the options show it: the client's homeowner contacts (24) or the members of a client contact group (25) with name, address,
+-- e-mail and phone.
+CREATE OR REPLACE FUNCTION API2_GetDirectoryListing(ClientID integer, ListingObjectType integer, GroupID integer, Options integer)
+RETURNS TABLE ("Name" text, "Address" text, "Email" text, "Phone" text)
+LANGUAGE sql STABLE AS $$
+  SELECT DISTINCT COALESCE(c.DisplayName, trim(COALESCE(c.FirstName, '') || ' ' || COALESCE(c.LastName, '')))::text,
+    trim(COALESCE(u.Address1, '') || ' ' || COALESCE(u.City, '') || ' ' || COALESCE(u.State, '') || ' ' || COALESCE(u.ZipCode, ''))::text,
+    c.Email1::text,
+    (SELECT COALESCE(p.AreaCode || '-', '') || p.Number FROM Phones p WHERE p.RefType = 24 AND p.RefID = c.ContactID AND NOT p.IsDeleted
+     ORDER BY p.IsPrimary DESC, p.PhoneID LIMIT 1)::text
+  FROM Contacts c JOIN LinkContactToUnitAccount l ON l.ContactID = c.ContactID AND NOT l.IsDeleted
+  JOIN UnitAccounts a ON a.UnitAccountID = l.UnitAccountID AND a.IsCurrent AND NOT a.IsDeleted JOIN Units u ON u.UnitID = a.UnitID
+  WHERE $2 = 24 AND a.ClientID = $1 AND NOT c.IsDeleted
+    AND NOT EXISTS (SELECT 1 FROM DirectoryOptOuts o WHERE o.RefType = 24 AND o.RefID = c.ContactID AND o.OptOutEntirely AND NOT o.IsDeleted)
+  UNION ALL
+  SELECT cc.Name::text, trim(COALESCE(cc.Address1, '') || ' ' || COALESCE(cc.City, '') || ' ' || COALESCE(cc.State, '') || ' ' || COALESCE(cc.ZipCode, ''))::text,
+    NULL::text, NULL::text
+  FROM ClientContacts cc
+  WHERE $2 = 25 AND cc.ClientID = $1 AND NOT cc.IsDeleted
+  ORDER BY 1
+$$;
+
+-- frmCaliberWebClient (directory settings): [LoadDirectoryClientSettings] @ClientID -> the client's settings rows (DirectorySetting(row)).
+CREATE OR REPLACE FUNCTION LoadDirectoryClientSettings(ClientID integer) RETURNS SETOF DirectorySettings
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM DirectorySettings s WHERE s.ClientID = $1 AND NOT s.IsDeleted ORDER BY s.Type, s.SettingsID
+$$;
+
+-- UtilityClasses.Directory.DirectorySetting.Save: [SaveDirectorySettings] @SettingsID .. @UserID, @NewID (in/out) -> the row's id.
+CREATE OR REPLACE FUNCTION SaveDirectorySettings(SettingsID integer, SettingsLevel integer, SettingsType integer, RefID integer, ClientID integer,
+  NameEnabled boolean, MailingAddressEnabled boolean, UnitAddressEnabled boolean, EmailEnabled boolean, PhoneNumberEnabled boolean,
+  PhotoEnabled boolean, IsDeleted boolean, UserID integer, INOUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE($1, 0) > 0 THEN
+    UPDATE DirectorySettings s SET SettingsLevel = $2, Type = $3, RefID = $4, ClientID = $5, NameEnabled = $6, MailingAddressEnabled = $7,
+      UnitAddressEnabled = $8, EmailEnabled = $9, PhoneNumberEnabled = $10, PhotoEnabled = $11, IsDeleted = $12, ModifiedBy = $13, LastModified = now()
+    WHERE s.SettingsID = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO DirectorySettings (SettingsLevel, Type, RefID, ClientID, NameEnabled, MailingAddressEnabled, UnitAddressEnabled, EmailEnabled,
+      PhoneNumberEnabled, PhotoEnabled, IsDeleted, ModifiedBy, LastModified)
+    VALUES ($2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, now()) RETURNING DirectorySettings.SettingsID INTO NewID;
+  END IF;
+END $$;
