@@ -1331,3 +1331,70 @@ BEGIN
     VALUES ($2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, now()) RETURNING DirectorySettings.SettingsID INTO NewID;
   END IF;
 END $$;
+
+-- ===== Homeowner contacts (CommonClasses.Contact) =====
+
+-- Contact.LoadFamilyMembers: "EXEC LoadFamilyMembers <ContactID>" -> FamilyMemberID, ContactID, Name, DOB, DOBSet, Notes.
+CREATE OR REPLACE FUNCTION LoadFamilyMembers(ContactID integer) RETURNS SETOF FamilyMembers
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM FamilyMembers f WHERE f.ContactID = $1 AND NOT f.IsDeleted ORDER BY f.Name, f.FamilyMemberID
+$$;
+
+-- Contact.LoadPets: "EXEC LoadPets <ContactID>" -> PetID, ContactID, Name, Type, Breed, Size, LicenseNumber, Notes.
+CREATE OR REPLACE FUNCTION LoadPets(ContactID integer) RETURNS SETOF Pets
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Pets p WHERE p.ContactID = $1 AND NOT COALESCE(p.IsDeleted, false) ORDER BY p.Name, p.PetID
+$$;
+
+-- Contact.LoadDirectoryOptOuts: "EXEC LoadDirectoryOptOuts <RefType>, <RefID>, <ContactGroupID>" -> OptOutID, RefType, RefID, ContactGroupID,
+-- ColumnName, OptOutEntirely, OptOutType.
+CREATE OR REPLACE FUNCTION LoadDirectoryOptOuts(RefType integer, RefID integer, ContactGroupID integer)
+RETURNS TABLE (OptOutID integer, RefType integer, RefID integer, ContactGroupID integer, ColumnName varchar, OptOutEntirely boolean, OptOutType integer)
+LANGUAGE sql STABLE AS $$
+  SELECT o.ID, o.RefType, o.RefID, o.ContactGroupID, o.ColumnName, o.OptOutEntirely, o.OptOutType FROM DirectoryOptOuts o
+  WHERE o.RefType = $1 AND o.RefID = $2 AND COALESCE(o.ContactGroupID, 0) = $3 AND NOT COALESCE(o.IsDeleted, false) ORDER BY o.ID
+$$;
+
+-- Contact.Save: ClearDirectoryOptOut @RefType, @RefID, @ContactGroupID clears the contact's opt-outs before they are written again.
+CREATE OR REPLACE FUNCTION ClearDirectoryOptOut(RefType integer, RefID integer, ContactGroupID integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM DirectoryOptOuts o WHERE o.RefType = $1 AND o.RefID = $2 AND COALESCE(o.ContactGroupID, 0) = $3
+$$;
+
+-- Contact.LoadAlternateAddresses: LoadContactAlternateAddresses @ContactID -> the contact's other mailing addresses.
+CREATE OR REPLACE FUNCTION LoadContactAlternateAddresses(ContactID integer) RETURNS SETOF ContactAlternateAddresses
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ContactAlternateAddresses a WHERE a.ContactID = $1 AND NOT COALESCE(a.IsDeleted, false) ORDER BY a.IsDefault DESC, a.AddressID
+$$;
+
+-- Contact.Save: SaveContact @ContactID .. @PreferredLanguageId, @NewID out (last) adds or changes a homeowner contact (the first person's
+-- name also as FirstName / LastName, which the lists read).
+CREATE OR REPLACE FUNCTION SaveContact(ContactID integer, Title1 varchar, FirstName1 varchar, MiddleInitial1 varchar, LastName1 varchar, Suffix1 varchar,
+  Title2 varchar, FirstName2 varchar, MiddleInitial2 varchar, LastName2 varchar, Suffix2 varchar, Entity varchar, DisplayName varchar,
+  SameAsUnit boolean, UnitNumber varchar, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar, Country varchar,
+  AllowLogIn boolean, Username1 varchar, Password1 varchar, Username2 varchar, Password2 varchar, OK2Email boolean, SendLetter boolean,
+  dtStart timestamp, dtEnd timestamp, DOB1 timestamp, DOB2 timestamp, DOB1Set boolean, DOB2Set boolean, AllowLogin2 boolean, LoginID1 integer,
+  LoginID2 integer, Renter boolean, RentalStartDate timestamp, RentalEndDate timestamp, CompanyName varchar, ExternalKey varchar, OptOut boolean,
+  InCareOf varchar, UserID integer, PreferredLanguageId integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE($1, 0) > 0 THEN
+    UPDATE Contacts c SET Title1 = $2, FirstName1 = $3, MiddleInitial1 = $4, LastName1 = $5, Suffix1 = $6, Title2 = $7, FirstName2 = $8,
+      MiddleInitial2 = $9, LastName2 = $10, Suffix2 = $11, Entity = $12, DisplayName = $13, SameAsUnit = $14, UnitNumber = $15, Address1 = $16,
+      Address2 = $17, City = $18, State = $19, ZipCode = $20, Country = $21, AllowLogIn = $22, Username1 = $23, Password1 = $24, Username2 = $25,
+      Password2 = $26, OK2Email = $27, SendLetter = $28, dtStart = $29, dtEnd = $30, DOB1 = $31, DOB2 = $32, DOB1Set = $33, DOB2Set = $34,
+      AllowLogin2 = $35, LoginID1 = $36, LoginID2 = $37, Renter = $38, RentalStartDate = $39, RentalEndDate = $40, CompanyName = $41,
+      ExternalKey = $42, OptOut = $43, InCareOf = $44, ModifiedBy = $45, LastModified = LOCALTIMESTAMP, PreferredLanguageId = $46,
+      FirstName = $3, LastName = $5
+    WHERE c.ContactID = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO Contacts (Title1, FirstName1, MiddleInitial1, LastName1, Suffix1, Title2, FirstName2, MiddleInitial2, LastName2, Suffix2, Entity,
+      DisplayName, SameAsUnit, UnitNumber, Address1, Address2, City, State, ZipCode, Country, AllowLogIn, Username1, Password1, Username2, Password2,
+      OK2Email, SendLetter, dtStart, dtEnd, DOB1, DOB2, DOB1Set, DOB2Set, AllowLogin2, LoginID1, LoginID2, Renter, RentalStartDate, RentalEndDate,
+      CompanyName, ExternalKey, OptOut, InCareOf, CreatedBy, LastModified, PreferredLanguageId, FirstName, LastName)
+    VALUES ($2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, $14, $15, $16, $17, $18, $19, $20, $21, $22, $23, $24, $25, $26, $27, $28, $29, $30,
+      $31, $32, $33, $34, $35, $36, $37, $38, $39, $40, $41, $42, $43, $44, $45, LOCALTIMESTAMP, $46, $3, $5)
+    RETURNING Contacts.ContactID INTO NewID;
+  END IF;
+END $$;
