@@ -1398,3 +1398,60 @@ BEGIN
     RETURNING Contacts.ContactID INTO NewID;
   END IF;
 END $$;
+
+-- ===== Maintenance company, vendors =====
+
+-- frmMaintenanceCompanyCategories / frmMCMaterials / frmMCTime: "EXEC LoadMaintenanceCompanyCategories" -> CategoryID, Category, LineItemCode.
+CREATE OR REPLACE FUNCTION LoadMaintenanceCompanyCategories() RETURNS SETOF MaintenanceCategories
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM MaintenanceCategories c WHERE NOT COALESCE(c.IsDeleted, false) ORDER BY c.Category
+$$;
+
+-- frmMaintenanceLocations / frmProblem / frmMCMaterials: "EXEC LoadMaintenanceCompanyLocations" -> MLocID, Location, SalesTax.
+CREATE OR REPLACE FUNCTION LoadMaintenanceCompanyLocations() RETURNS SETOF MaintenanceLocations
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM MaintenanceLocations l WHERE NOT COALESCE(l.IsDeleted, false) ORDER BY l.Location
+$$;
+
+-- frmMaintenanceCompany / frmMCMaterials: "EXEC LoadMaterials" -> the materials (Material(row)).
+CREATE OR REPLACE FUNCTION LoadMaterials() RETURNS SETOF Materials
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Materials m WHERE NOT COALESCE(m.IsDeleted, false) ORDER BY m.PartNumber, m.MaterialID
+$$;
+
+-- Vendor.LoadVendorContacts / frmMaintenanceCompany: "EXEC LoadVendorContacts <VendorID>" -> the vendor's contacts (VendorContact(row)),
+-- the primary one first.
+CREATE OR REPLACE FUNCTION LoadVendorContacts(VendorID integer) RETURNS SETOF VendorContacts
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM VendorContacts c WHERE c.VendorID = $1 AND NOT COALESCE(c.IsDeleted, false) ORDER BY c.IsPrimary DESC, c.Name, c.VContactID
+$$;
+
+-- frmMaintenanceCompany: "EXEC LoadVendorContactsForMaintenanceCompany <VendorID>" -> the vendor's contacts that work for the maintenance
+-- company (MaintenanceCompany set), with their hourly rates.
+CREATE OR REPLACE FUNCTION LoadVendorContactsForMaintenanceCompany(VendorID integer) RETURNS SETOF VendorContacts
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM VendorContacts c WHERE c.VendorID = $1 AND COALESCE(c.MaintenanceCompany, false) AND NOT COALESCE(c.IsDeleted, false)
+  ORDER BY c.Name, c.VContactID
+$$;
+
+-- frmMaintenanceCompany: "EXEC LoadVendorsForMaintenanceCompany" -> the vendors in the maintenance company: VendorID, CompanyName, Location.
+CREATE OR REPLACE FUNCTION LoadVendorsForMaintenanceCompany() RETURNS SETOF Vendors
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Vendors v WHERE COALESCE(v.MaintenanceCompany, false) AND NOT v.IsDeleted ORDER BY v.CompanyName, v.Location
+$$;
+
+-- frmVendors (the dashboards' vendor list) / frmMaintenanceCompany / frmVendorCredits: "EXEC LoadVendorsShort <Level>, <RefID>" -> the
+-- vendors of the company (-1), of a division (0) or of an association (1) they are assigned to: VendorID, CompanyName, DBA, Location,
+-- PrimaryContactName, Phone.
+CREATE OR REPLACE FUNCTION LoadVendorsShort(Level integer, RefID integer)
+RETURNS TABLE (VendorID integer, CompanyName varchar, DBA varchar, Location varchar, PrimaryContactName varchar, Phone varchar, Email varchar,
+  VendorCode varchar, IsActive boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT v.VendorID, v.CompanyName::varchar, v.DBA::varchar, v.Location::varchar, v.PrimaryContactName::varchar, v.Phone::varchar, v.Email::varchar,
+    v.VendorCode::varchar, v.IsActive
+  FROM Vendors v
+  WHERE NOT v.IsDeleted
+    AND ($1 NOT IN (0, 1) OR EXISTS (SELECT 1 FROM VendorAssignments a WHERE a.VendorID = v.VendorID AND a.RefType = $1 AND a.RefID = $2
+                                      AND NOT COALESCE(a.DoNotAllow, false)))
+  ORDER BY COALESCE(NULLIF(v.DBA, ''), v.CompanyName), v.Location
+$$;
