@@ -1455,3 +1455,42 @@ LANGUAGE sql STABLE AS $$
                                       AND NOT COALESCE(a.DoNotAllow, false)))
   ORDER BY COALESCE(NULLIF(v.DBA, ''), v.CompanyName), v.Location
 $$;
+
+-- ===== Alerts on the main window (ucAdmin) =====
+
+-- ucAdmin (an accounting request alert): "EXEC GetAccountingRequestDetail <RequestID>" -> the request with its home, owner, association
+-- and the linked charge (AccountingRequest(row)).
+CREATE OR REPLACE FUNCTION GetAccountingRequestDetail(RequestID integer)
+RETURNS TABLE (AccountingRequestID integer, RequestText text, RequestType integer, RequestDate timestamp, ClientID integer, GroupID integer, UnitID integer,
+  UnitAccountID integer, ARTransactionID integer, TAcctID integer, Status integer, DivisionID integer, IsDeleted boolean, CreatedBy integer,
+  UnitAddress varchar, PrimaryOwner varchar, PrimaryOwnerID integer, ClientName varchar, UnitAccountNumber varchar, PostingDate timestamp,
+  PostingCode varchar, Description text, RefNumber varchar, Amount numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT r.AccountingRequestID, r.RequestText::text, r.RequestType, r.RequestDate, r.ClientID, u.GroupID, r.UnitID, r.UnitAccountID, r.ARTransactionID,
+    r.TAcctID, r.Status, c.DivisionID, r.IsDeleted, r.CreatedBy, u.Address1::varchar, o.DisplayName::varchar, o.ContactID, c.ClientName::varchar,
+    a.AccountNumber::varchar, t.PostingDate, pc.PostingCode::varchar, t.Description::text, t.RefNumber::varchar, t.Amount::numeric
+  FROM AccountingRequests r
+  LEFT JOIN Clients c ON c.ClientID = r.ClientID
+  LEFT JOIN Units u ON u.UnitID = r.UnitID
+  LEFT JOIN UnitAccounts a ON a.UnitAccountID = r.UnitAccountID
+  LEFT JOIN LATERAL (SELECT ct.ContactID, COALESCE(ct.DisplayName, trim(COALESCE(ct.FirstName, '') || ' ' || COALESCE(ct.LastName, ''))) AS DisplayName
+                     FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID
+                     WHERE l.UnitAccountID = r.UnitAccountID AND NOT l.IsDeleted ORDER BY l.IsPrimary DESC, ct.ContactID LIMIT 1) o ON true
+  LEFT JOIN ARTransactions t ON t.ARTransactionID = r.ARTransactionID AND r.ARTransactionID > 0
+  LEFT JOIN PostingCodes pc ON pc.PostingCodeID = t.PostingCodeID
+  WHERE r.AccountingRequestID = $1
+$$;
+
+-- ucAdmin (an invoice alert): [GetClientIDForInvoice] @InvoiceID, @UserID -> the invoice's association, 0 where there is none.
+CREATE OR REPLACE FUNCTION GetClientIDForInvoice(InvoiceID integer, UserID integer) RETURNS TABLE (ClientID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT COALESCE((SELECT i.ClientID FROM Invoices i JOIN Clients c ON c.ClientID = i.ClientID AND NOT c.IsDeleted
+                   WHERE i.InvoiceID = $1 AND NOT i.IsDeleted), 0)
+$$;
+
+-- ucAdmin (a violation alert), frmUnitList, frmDXPlatMap, frmChangeOwnerWizard: "EXEC LoadViolation <ViolationID>" -> the violation's row
+-- (Violation(row) reads the columns it finds).
+CREATE OR REPLACE FUNCTION LoadViolation(ViolationID integer) RETURNS SETOF Violations
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Violations v WHERE v.ViolationID = $1 AND NOT v.IsDeleted
+$$;
