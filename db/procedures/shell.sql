@@ -1494,3 +1494,101 @@ CREATE OR REPLACE FUNCTION LoadViolation(ViolationID integer) RETURNS SETOF Viol
 LANGUAGE sql STABLE AS $$
   SELECT * FROM Violations v WHERE v.ViolationID = $1 AND NOT v.IsDeleted
 $$;
+
+-- ===== Lockbox imports (frmMain, ucAdmin's auto lockbox alerts) =====
+
+-- frmMain (AR > Lockbox menu) / AutomatedBankingIntegration: "EXEC LoadLockboxImports <ImportTypeEnum>" -> the import definitions of that
+-- type with the bank each is linked to: ImportDefinitionID, DefinitionName, BankID ...
+CREATE OR REPLACE FUNCTION LoadLockboxImports(ImportTypeEnum integer)
+RETURNS TABLE (ImportDefinitionID integer, DefinitionName varchar, ImportTypeEnum integer, LockboxTAccountID integer, LockboxPostingCodeID integer,
+  BankID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT d.ImportDefinitionID, d.DefinitionName::varchar, d.ImportTypeEnum, d.LockboxTAccountID, d.LockboxPostingCodeID,
+    (SELECT l.BankID FROM ImportLinkToBank l WHERE l.ImportDefID = d.ImportDefinitionID ORDER BY l.LinkID LIMIT 1)
+  FROM ImportDefinitions d WHERE NOT d.IsDeleted AND d.ImportTypeEnum = $1 ORDER BY d.ImportDefinitionID
+$$;
+
+-- frmMain: "EXEC CheckForUsedLockboxFile <FileName>" -> how many times that file was imported before.
+CREATE OR REPLACE FUNCTION CheckForUsedLockboxFile(FileName varchar) RETURNS TABLE (UsedCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT count(*)::integer FROM UsedLockboxFiles f WHERE lower(f.FileName) = lower($1)
+$$;
+
+-- frmMain / ucAdmin / AutomatedBankingIntegration: "EXEC WriteUsedLockboxFile <FileName>, <UserID>" records the import of the file -> its id.
+CREATE OR REPLACE FUNCTION WriteUsedLockboxFile(FileName varchar, UserID integer) RETURNS TABLE (LockboxFileID integer)
+LANGUAGE sql AS $$
+  INSERT INTO UsedLockboxFiles (FileName, CreatedBy) VALUES ($1, $2) RETURNING UsedLockboxFiles.LockboxFileID
+$$;
+
+-- frmMain: "EXEC ThisBankIsUsingTheAutoLockboxScheduledTaskFeature <BankID>" -> whether the bank's lockbox comes in by the automated
+-- banking integration.
+CREATE OR REPLACE FUNCTION ThisBankIsUsingTheAutoLockboxScheduledTaskFeature(BankID integer) RETURNS TABLE (InUse boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT COALESCE((SELECT COALESCE(b.UseAdvancedIntegration, 0) > 0 FROM Banks b WHERE b.BankID = $1), false)
+$$;
+
+-- frmMain (rows left out of a manual lockbox import): SaveLockboxDidNotProcess @AccountNumber .. @Reason, @UserID keeps the row and why.
+CREATE OR REPLACE FUNCTION SaveLockboxDidNotProcess(AccountNumber varchar, CreditAmount numeric, PostingDate timestamp, Description text,
+  RefNumber varchar, GroupID integer, ClientID integer, Client varchar, PostingCodeID varchar, TAcctID integer, UnitAccountNumber varchar,
+  DisplayName varchar, ExtraData text, UniqueID integer, Reason text, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO LockboxDidNotProcess (AccountNumber, CreditAmount, PostingDate, Description, RefNumber, GroupID, ClientID, Client, PostingCodeID, TAcctID,
+    UnitAccountNumber, DisplayName, ExtraData, UniqueID, Reason, CreatedBy)
+  VALUES ($1, $2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, $14, $15, $16)
+$$;
+
+-- frmMain / ucAdmin / AutomatedBankingIntegration: [SaveLockboxReport] @PostingDate, @BankID, @TransCount, @LockboxFileID, @UserID,
+-- @NewID out: the report of a posted lockbox file.
+CREATE OR REPLACE FUNCTION SaveLockboxReport(PostingDate timestamp, BankID integer, TransCount integer, LockboxFileID integer, UserID integer,
+  OUT NewID integer)
+LANGUAGE sql AS $$
+  INSERT INTO LockboxReports (PostingDate, BankID, TransCount, LockboxFileID, CreatedBy, DateCreated) VALUES ($1, $2, $3, $4, $5, LOCALTIMESTAMP)
+  RETURNING LockboxReports.ReportID
+$$;
+
+-- ucAdmin (auto lockbox alert, "do not process"): "EXEC AutoLockboxDoNotProcessRecord <RecordID>, <BankBatchID>, <UserID>".
+CREATE OR REPLACE FUNCTION AutoLockboxDoNotProcessRecord(RecordID integer, BankBatchID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE LockboxRecords r SET DoNotProcess = true, BankBatchID = COALESCE(NULLIF($2, 0), r.BankBatchID) WHERE r.RecordID = $1
+$$;
+
+-- ucAdmin (auto lockbox alert, posted again): "EXEC AutoLockboxRecordProcessed <RecordID>, <BankBatchID>, <UserID>".
+CREATE OR REPLACE FUNCTION AutoLockboxRecordProcessed(RecordID integer, BankBatchID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE LockboxRecords r SET Posted = true, Matched = true, ErrorMessage = NULL, BankBatchID = COALESCE(NULLIF($2, 0), r.BankBatchID) WHERE r.RecordID = $1
+$$;
+
+-- ucAdmin / AutomatedBankingIntegration: "EXEC FixLockboxRecordARTransactionMisMatches" links each lockbox record to the payment posted
+-- from it (ARTransactions.LockboxRecordID) where the record names another or none.
+CREATE OR REPLACE FUNCTION FixLockboxRecordARTransactionMisMatches() RETURNS void
+LANGUAGE sql AS $$
+  UPDATE LockboxRecords r SET ARTransactionID = t.ARTransactionID, Posted = true
+  FROM ARTransactions t WHERE t.LockboxRecordID = r.RecordID AND NOT t.IsDeleted AND COALESCE(r.ARTransactionID, 0) <> t.ARTransactionID
+$$;
+
+-- ucAdmin / AutomatedBankingIntegration: "EXEC AUTO_LockboxAlreadyPosted <BankDataType>, <LockboxID>, <BankAccountNumber>" -> whether a
+-- lockbox record of that bank item was posted already.
+CREATE OR REPLACE FUNCTION AUTO_LockboxAlreadyPosted(BankDataType integer, LockboxID bigint, BankAccountNumber bigint) RETURNS TABLE (AlreadyPosted boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT EXISTS (SELECT 1 FROM LockboxRecords r WHERE r.BankDataType = $1 AND r.BankPrimaryKey = $2 AND r.BankAccountNumber = $3
+                 AND COALESCE(r.Posted, false) AND NOT COALESCE(r.IsDeleted, false))
+$$;
+
+-- ucAdmin / AutomatedBankingIntegration: "EXEC GetLockboxExtraData <AccountNumber>, <UsePriorAccountNumbers>, <AssociationID>" -> the
+-- homeowner account a lockbox payment is for, with its owner, association and the association's lockbox posting code: UnitAccountID,
+-- DisplayName, Description, PostingCodeID, GroupID, ClientID, ClientName, TAcctID, BankAccountNumber.
+CREATE OR REPLACE FUNCTION GetLockboxExtraData(AccountNumber varchar, UsePriorAccountNumbers boolean, AssociationID varchar)
+RETURNS TABLE (UnitAccountID integer, DisplayName varchar, Description varchar, PostingCodeID integer, GroupID integer, ClientID integer,
+  ClientName varchar, TAcctID integer, BankAccountNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.UnitAccountID,
+    (SELECT COALESCE(ct.DisplayName, trim(COALESCE(ct.FirstName, '') || ' ' || COALESCE(ct.LastName, ''))) FROM LinkContactToUnitAccount l
+     JOIN Contacts ct ON ct.ContactID = l.ContactID WHERE l.UnitAccountID = a.UnitAccountID AND NOT l.IsDeleted ORDER BY l.IsPrimary DESC, ct.ContactID LIMIT 1)::varchar,
+    'Lockbox Payment'::varchar, pc.PostingCodeID, a.GroupID, c.ClientID, c.ClientName::varchar, pc.TAcctID, NULL::varchar
+  FROM UnitAccounts a JOIN Clients c ON c.ClientID = a.ClientID
+  LEFT JOIN LATERAL (SELECT p.PostingCodeID, p.TAcctID FROM PostingCodes p WHERE p.ClientID = c.ClientID AND p.LockboxFlag AND NOT p.IsDeleted
+                     ORDER BY p.Precedence, p.PostingCodeID LIMIT 1) pc ON true
+  WHERE NOT a.IsDeleted AND (a.AccountNumber = $1 OR (COALESCE($2, false) AND a.PriorAccountNumber = $1))
+    AND (COALESCE($3, '') = '' OR c.ClientCode = $3 OR c.ClientID::text = $3)
+  ORDER BY a.IsCurrent DESC, a.UnitAccountID DESC
+$$;

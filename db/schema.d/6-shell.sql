@@ -63,3 +63,23 @@ CREATE TABLE IF NOT EXISTS DirectorySettings (
   ModifiedBy integer, LastModified timestamp,
   IsDeleted boolean NOT NULL DEFAULT false
 );
+
+-- The lockbox files already imported (WriteUsedLockboxFile, CheckForUsedLockboxFile); the report of
+-- a posted file points at its row.
+CREATE TABLE IF NOT EXISTS UsedLockboxFiles (
+  LockboxFileID serial PRIMARY KEY,
+  FileName varchar(1024),
+  CreatedBy integer,
+  DateCreated timestamp NOT NULL DEFAULT LOCALTIMESTAMP
+);
+
+-- The lockbox rows the user left out of a manual import, with the reason (SaveLockboxDidNotProcess).
+CREATE TABLE IF NOT EXISTS LockboxDidNotProcess (
+  ID serial PRIMARY KEY,
+  AccountNumber varchar(50), CreditAmount numeric(19,4), PostingDate timestamp, Description text, RefNumber varchar(50),
+  GroupID integer, ClientID integer, Client varchar(200), PostingCodeID varchar(50), TAcctID integer, UnitAccountNumber varchar(50),
+  DisplayName varchar(200), ExtraData text, UniqueID integer, Reason text,
+  CreatedBy integer, DateCreated timestamp NOT NULL DEFAULT LOCALTIMESTAMP
+);
+ALTER TABLE LockboxReports ADD COLUMN IF NOT EXISTS PostingDate timestamp;
+ALTER TABLE LockboxReports ADD COLUMN IF NOT EXISTS CreatedBy integer;
