@@ -1592,3 +1592,37 @@ LANGUAGE sql STABLE AS $$
     AND (COALESCE($3, '') = '' OR c.ClientCode = $3 OR c.ClientID::text = $3)
   ORDER BY a.IsCurrent DESC, a.UnitAccountID DESC
 $$;
+
+-- ===== The data layer's own calls (CaliberData.Data) =====
+
+-- Data.UploadObject: UploadObject @BlobColumn, @TableName, @IDCol, @ID, @BLOB stores the bytes in that column of the row -> the row's id
+-- (a scalar). With no such row and an ID of 0 or less, a new row holding the bytes is added and its id handed back.
+CREATE OR REPLACE FUNCTION UploadObject(BlobColumn varchar, TableName varchar, IDCol varchar, ID integer, BLOB bytea) RETURNS TABLE (ObjectID integer)
+LANGUAGE plpgsql AS $$
+DECLARE n integer; v integer;
+BEGIN
+  EXECUTE format('UPDATE %I SET %I = $1 WHERE %I = $2', lower($2), lower($1), lower($3)) USING $5, $4;
+  GET DIAGNOSTICS n = ROW_COUNT;
+  IF n = 0 AND COALESCE($4, 0) <= 0 THEN
+    EXECUTE format('INSERT INTO %I (%I) VALUES ($1) RETURNING %I', lower($2), lower($1), lower($3)) USING $5 INTO v;
+    RETURN QUERY SELECT v;
+  ELSE
+    RETURN QUERY SELECT $4;
+  END IF;
+END $$;
+
+-- Data.DownloadObject: "EXEC DownloadObject ?, ?, ?, ?" (@BlobColumn, @TableName, @IDCol, @ID) -> the bytes kept in that column of the row.
+CREATE OR REPLACE FUNCTION DownloadObject(BlobColumn varchar, TableName varchar, IDCol varchar, ID integer) RETURNS TABLE (BLOB bytea)
+LANGUAGE plpgsql STABLE AS $$
+BEGIN
+  RETURN QUERY EXECUTE format('SELECT %I::bytea FROM %I WHERE %I = $1', lower($1), lower($2), lower($3)) USING $4;
+END $$;
+
+-- Data.ValidateAndConfirmToken: FinalizeAndValidateTransactionConfirmation @TCID, @Ret out marks the token's transaction written;
+-- Ret is false for a token that was never handed out.
+CREATE OR REPLACE FUNCTION FinalizeAndValidateTransactionConfirmation(TCID integer, OUT Ret boolean)
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE GLTransactionConfirmations t SET Success = true, ConfirmedDate = LOCALTIMESTAMP WHERE t.TCID = $1;
+  Ret := FOUND;
+END $$;

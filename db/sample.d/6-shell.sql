@@ -1,0 +1,7 @@
+-- Sample rows for the shell group's later jobs: the field codes the template editors list and the
+-- demo data form edits, each with its demo value.
+INSERT INTO FieldCodes (FieldCodeType, Code, Label, Description, DemoData, Violation, WorkOrder, Statement, Delinquency, Architectural, Miscellaneous) VALUES
+  (0, '[OwnerName]', 'Owner Name', 'The primary owner''s name', 'James Carter', true, true, true, true, true, true),
+  (0, '[UnitAddress]', 'Unit Address', 'The home''s street address', '12 Willow Ln', true, true, true, true, true, true),
+  (0, '[AccountNumber]', 'Account Number', 'The homeowner account number', 'WCH-0001', false, false, true, true, false, true),
+  (0, '[ViolationDate]', 'Violation Date', 'The date the violation was observed', '01/15/2026', true, false, false, false, false, false);
