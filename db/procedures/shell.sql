@@ -952,10 +952,10 @@ BEGIN
   END IF;
 END $$;
 
--- CaliberData.PostingCode.Save: "EXEC CPG_SetPostingCode <PostingCodeID>, <PaymentGateway>" marks the code for the payment gateway.
-CREATE OR REPLACE FUNCTION CPG_SetPostingCode(PostingCodeID integer, PaymentGateway boolean) RETURNS void
+-- CaliberData.PostingCode.Save: "EXEC CPG_SetPostingCode <PostingCodeID>, <PaymentGateway 1|0>" marks the code for the payment gateway.
+CREATE OR REPLACE FUNCTION CPG_SetPostingCode(PostingCodeID integer, PaymentGateway integer) RETURNS void
 LANGUAGE sql AS $$
-  UPDATE PostingCodes p SET PaymentGateway = COALESCE($2, false) WHERE p.PostingCodeID = $1
+  UPDATE PostingCodes p SET PaymentGateway = COALESCE($2, 0) <> 0 WHERE p.PostingCodeID = $1
 $$;
 
 -- ===== Demo data, field codes =====
@@ -1574,10 +1574,10 @@ LANGUAGE sql STABLE AS $$
                  AND COALESCE(r.Posted, false) AND NOT COALESCE(r.IsDeleted, false))
 $$;
 
--- ucAdmin / AutomatedBankingIntegration: "EXEC GetLockboxExtraData <AccountNumber>, <UsePriorAccountNumbers>, <AssociationID>" -> the
+-- ucAdmin / AutomatedBankingIntegration: "EXEC GetLockboxExtraData <AccountNumber>, <UsePriorAccountNumbers 1|0>, <AssociationID>" -> the
 -- homeowner account a lockbox payment is for, with its owner, association and the association's lockbox posting code: UnitAccountID,
 -- DisplayName, Description, PostingCodeID, GroupID, ClientID, ClientName, TAcctID, BankAccountNumber.
-CREATE OR REPLACE FUNCTION GetLockboxExtraData(AccountNumber varchar, UsePriorAccountNumbers boolean, AssociationID varchar)
+CREATE OR REPLACE FUNCTION GetLockboxExtraData(AccountNumber varchar, UsePriorAccountNumbers integer, AssociationID varchar)
 RETURNS TABLE (UnitAccountID integer, DisplayName varchar, Description varchar, PostingCodeID integer, GroupID integer, ClientID integer,
   ClientName varchar, TAcctID integer, BankAccountNumber varchar)
 LANGUAGE sql STABLE AS $$
@@ -1588,7 +1588,7 @@ LANGUAGE sql STABLE AS $$
   FROM UnitAccounts a JOIN Clients c ON c.ClientID = a.ClientID
   LEFT JOIN LATERAL (SELECT p.PostingCodeID, p.TAcctID FROM PostingCodes p WHERE p.ClientID = c.ClientID AND p.LockboxFlag AND NOT p.IsDeleted
                      ORDER BY p.Precedence, p.PostingCodeID LIMIT 1) pc ON true
-  WHERE NOT a.IsDeleted AND (a.AccountNumber = $1 OR (COALESCE($2, false) AND a.PriorAccountNumber = $1))
+  WHERE NOT a.IsDeleted AND (a.AccountNumber = $1 OR (COALESCE($2, 0) <> 0 AND a.PriorAccountNumber = $1))
     AND (COALESCE($3, '') = '' OR c.ClientCode = $3 OR c.ClientID::text = $3)
   ORDER BY a.IsCurrent DESC, a.UnitAccountID DESC
 $$;

@@ -1,0 +1,129 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+' More of the main window's own jobs (group 'shell' of the data host): demo data, posting codes,
+' homeowner contacts, the web site's invoice note, the drive order's homes. Each starts where the
+' program stands after the login and the edition check.
+Public Class ShellJobTests2
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Caliber.Globals.DT = mDB.Data
+        Common_Objects.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+        Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
+        Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+    End Sub
+
+    ' A designer's control or a form's private field, by name.
+    Private Shared Function Member(owner As Object, name As String) As Object
+        Dim p As PropertyInfo = owner.GetType().GetProperty(name, Any)
+        If p IsNot Nothing Then Return p.GetValue(owner)
+        Return owner.GetType().GetField(name, Any).GetValue(owner)
+    End Function
+
+    Private Shared Sub Invoke(target As Object, name As String, ParamArray args As Object())
+        target.GetType().GetMethod(name, Any).Invoke(target, args)
+    End Sub
+
+    Private ReadOnly Property Cp As CaliberData.ConnectionParameters
+        Get
+            Return New CaliberData.ConnectionParameters(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, SharedObjects.Globals.gUsr)
+        End Get
+    End Property
+
+    ' Demo data (frmEditDemoData): a field code's demo value changed in the grid and saved is what
+    ' the form shows when it opens again.
+    <Fact>
+    Public Sub DemoData_AChangedValueIsShownWhenTheFormOpensAgain()
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmEditDemoData()
+                        f.Show()
+                        Dim grid As Object = Member(f, "dgMain")
+                        Dim row As DataGridViewRow = CType(grid.AllRows, IEnumerable).Cast(Of DataGridViewRow).Single(Function(r) CStr(grid.GetCellValue(r, 0)) = "[OwnerName]")
+                        grid.SetCellValue(row, 1, "Ana Silva")
+                        Invoke(f, "btnSave_Click", Nothing, EventArgs.Empty)
+                    End Using
+                    Using f As New Caliber.frmEditDemoData()
+                        f.Show()
+                        Dim grid As Object = Member(f, "dgMain")
+                        Dim values = CType(grid.AllRows, IEnumerable).Cast(Of DataGridViewRow).ToDictionary(Function(r) CStr(grid.GetCellValue(r, 0)), Function(r) CStr(grid.GetCellValue(r, 1)))
+                        Assert.Equal("Ana Silva", values("[OwnerName]"))
+                        Assert.Equal("12 Willow Ln", values("[UnitAddress]"))
+                    End Using
+                End Sub)
+    End Sub
+
+    ' Posting codes: a new code saved with the payment gateway set is read back by its ID, as the
+    ' billing and architectural jobs load it.
+    <Fact>
+    Public Sub PostingCode_SavedWithThePaymentGateway_IsReadBackByItsID()
+        Dim er As String = ""
+        Dim pc As New CaliberData.PostingCode With {.bg = "POOL", .LineItemDescription = "Pool key fee", .ClientID = 1, .PaymentGateway = True}
+        Assert.True(pc.Save(mDB.Data, er), er)
+        Assert.True(pc.ID > 0)
+        Dim back = CType(GetType(Caliber.frmMain).Assembly.GetType("Caliber.Functions").GetMethod("GetPostingCodeFromID").Invoke(Nothing, {pc.ID}), CaliberData.PostingCode)
+        Assert.Equal("POOL", back.bg)
+        Assert.Equal("Pool key fee", back.LineItemDescription)
+        Assert.True(back.PaymentGateway)
+    End Sub
+
+    ' Homeowner contacts (CommonClasses.Contact): a new contact saved with a family member and a pet
+    ' has them when it is loaded again; saving it again changes its row rather than adding one.
+    <Fact>
+    Public Sub Contact_SavedWithAFamilyMemberAndAPet_LoadsThemBack()
+        Dim er As String = ""
+        Dim c As New CommonClasses.Contact(Cp) With {.FirstName1 = "Rosa", .LastName1 = "Lopez", .DisplayName = "Rosa Lopez"}
+        c.FamilyMembers.Add(New CommonClasses.FamilyMember With {.Name = "Leo Lopez"})
+        c.Pets.Add(New CommonClasses.Pet With {.Name = "Biscuit", .Type = "Dog"})
+        Assert.True(c.Save(er), er)
+        Assert.True(c.ContactID > 0)
+        Dim id As Integer = c.ContactID
+        c.DisplayName = "Rosa M. Lopez"
+        Assert.True(c.Save(er), er)
+        Assert.Equal(id, c.ContactID)
+
+        Dim back As New CommonClasses.Contact(Cp) With {.ContactID = id}
+        Assert.Equal({"Leo Lopez"}, back.FamilyMembers.Select(Function(m) m.Name).ToArray())
+        Assert.Equal({"Biscuit"}, back.Pets.Select(Function(p) p.Name).ToArray())
+        Dim name As Object = Nothing
+        Assert.True(mDB.Data.SelectScalarObject("SELECT DisplayName FROM Contacts WHERE ContactID = " & id, name, "s", er), er)
+        Assert.Equal("Rosa M. Lopez", CStr(name))
+    End Sub
+
+    ' Web site invoice settings (frmCaliberWebInvoiceSettings): the note saved with the settings is
+    ' the note the form shows when it opens again.
+    <Fact>
+    Public Sub WebInvoiceSettings_TheSavedNoteIsShownWhenTheFormOpensAgain()
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmCaliberWebInvoiceSettings(New Common_Objects.CaliberWebInvoiceSettings(), False)
+                        f.Show()
+                        CType(Member(f, "MemoEdit1"), Control).Text = "Invoices over 30 days go to the board."
+                        Invoke(f, "SaveCustomNote")
+                    End Using
+                    Using f As New Caliber.frmCaliberWebInvoiceSettings(New Common_Objects.CaliberWebInvoiceSettings(), False)
+                        f.Show()
+                        Assert.Equal("Invoices over 30 days go to the board.", CType(Member(f, "MemoEdit1"), Control).Text)
+                    End Using
+                End Sub)
+    End Sub
+
+    ' Drive order (frmSetDriveOrder loads the group's homes whole through DataCore): the group's
+    ' homes come back with their whole rows, in drive order.
+    <Fact>
+    Public Sub DriveOrder_TheGroupsHomesLoadWhole()
+        Dim core As DataCore.Core = Caliber.Globals.gCore
+        core.LoadStubs()
+        Dim g = CType(core.GetObjectFromID(DataCore.Core.MainObjectTypes.Group, 1), Common_Objects.Group)
+        Dim er As String = ""
+        Assert.True(core.Units.LoadFull(g, er), er)
+        Assert.Equal({"12 Willow Ln", "14 Willow Ln", "16 Willow Ln"}, g.AllUnits.Cast(Of Common_Objects.Unit).Select(Function(u) u.Address1).ToArray())
+        Assert.All(g.AllUnits.Cast(Of Common_Objects.Unit), Sub(u) Assert.Equal("Springfield", u.City))
+    End Sub
+
+End Class
