@@ -1626,3 +1626,94 @@ BEGIN
   UPDATE GLTransactionConfirmations t SET Success = true, ConfirmedDate = LOCALTIMESTAMP WHERE t.TCID = $1;
   Ret := FOUND;
 END $$;
+
+-- ===== Templates, documents, general ledger, errors =====
+
+-- Functions.LoadTemplate / DataCore.Core / the printing engine / template editors: "EXEC LoadTemplate <TemplateID>" -> the template's row
+-- (Template(row)).
+CREATE OR REPLACE FUNCTION LoadTemplate(TemplateID integer) RETURNS SETOF Templates
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Templates t WHERE t.TemplateID = $1
+$$;
+
+-- CommonClasses.Document.Save: SaveDocumentWithDocBlobID @DocumentID .. @UserID, @DocBlobID, @NewID out adds or changes a document. A new
+-- document keeps its bytes in its own row (DocBlobID its own id) unless it names the row that holds them, whose bytes it then shares.
+CREATE OR REPLACE FUNCTION SaveDocumentWithDocBlobID(DocumentID integer, ItemID integer, ItemType integer, DocTitle varchar, UniqueName varchar,
+  DocPath text, AddedBy varchar, Extension varchar, UploadDate timestamp, DocType integer, DisplayOrder integer, DisplayOnWeb boolean,
+  UserID integer, DocBlobID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE($1, 0) > 0 THEN
+    UPDATE Documents d SET ItemID = $2, ItemType = $3, DocTitle = $4, UniqueName = $5, DocPath = $6, AddedBy = $7, Extension = $8, UploadDate = $9,
+      DocType = $10, DisplayOrder = $11, DisplayOnWeb = $12, DocBlobID = COALESCE($14, d.DocBlobID)
+    WHERE d.DocumentID = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO Documents (ItemID, ItemType, DocTitle, UniqueName, DocPath, AddedBy, Extension, UploadDate, DocType, DisplayOrder, DisplayOnWeb, DocBlobID, DocBLOB)
+    VALUES ($2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $14, (SELECT b.DocBLOB FROM Documents b WHERE b.DocumentID = $14))
+    RETURNING Documents.DocumentID INTO NewID;
+    UPDATE Documents d SET DocBlobID = NewID WHERE d.DocumentID = NewID AND d.DocBlobID IS NULL;
+  END IF;
+END $$;
+
+-- CaliberData.GeneralLedgerEntry.Save / GLData: [WriteGeneralLedgerEntry] @ClientID, @TransactionID, @AccountID, @Debit, @Amount, @CostCenterID,
+-- @Description, @LongDescription, @Reconciled, @ReconciledID, @PostingDate, @Source, @UserID, @NewID out writes one line of a GL transaction.
+CREATE OR REPLACE FUNCTION WriteGeneralLedgerEntry(ClientID integer, TransactionID integer, AccountID integer, Debit boolean, Amount numeric,
+  CostCenterID integer, Description text, LongDescription text, Reconciled boolean, ReconciledID integer, PostingDate timestamp, Source integer,
+  UserID integer, OUT NewID integer)
+LANGUAGE sql AS $$
+  INSERT INTO GeneralLedger (ClientID, TransactionID, AccountID, Debit, Amount, CostCenterID, Description, LongDescription, Reconciled, ReconciledID,
+    PostingDate, Source, CreatedBy, DateCreated, IsDeleted)
+  VALUES ($1, $2, $3, $4, $5, $6, $7, $8, COALESCE($9, false), $10, $11, $12, $13, LOCALTIMESTAMP, false)
+  RETURNING GeneralLedger.GLID
+$$;
+
+-- ErrorReporting.PrintErrors / CaliberPrinting: [CreatePrintErrorLog] @RefType, @RefID, @ErrorType, @ErrorMessage, @StackTrace, @UserID,
+-- @MachineName, @MachineUser records a print job's error.
+CREATE OR REPLACE FUNCTION CreatePrintErrorLog(RefType integer, RefID integer, ErrorType integer, ErrorMessage text, StackTrace text, UserID integer,
+  MachineName varchar, MachineUser varchar) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO PrintErrorLog (RefType, RefID, ErrorType, ErrorMessage, StackTrace, UserID, MachineName, MachineUser) VALUES ($1, $2, $3, $4, $5, $6, $7, $8)
+$$;
+
+-- frmManagementCompanySettings (auto fines turned on): "EXEC SetAllOpenViolationsToAllowAutoFines" lets the violations still open (open,
+-- monitored, past due) be fined automatically from today.
+CREATE OR REPLACE FUNCTION SetAllOpenViolationsToAllowAutoFines() RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Violations v SET AutoFines = true, AutoFineStartDate = CURRENT_DATE WHERE NOT v.IsDeleted AND v.Status IN (0, 2, 4) AND NOT COALESCE(v.AutoFines, false)
+$$;
+
+-- ===== Main window: e-mail, positive pay, account numbers =====
+
+-- frmMain (after the login): "EXEC HasLocalEmailSettings <EmployeeID>" -> whether the employee has e-mail settings of their own.
+CREATE OR REPLACE FUNCTION HasLocalEmailSettings(EmployeeID integer) RETURNS TABLE (HasSettings boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT EXISTS (SELECT 1 FROM EmailSettings s WHERE s.EmployeeID = $1 AND NOT COALESCE(s.IsGlobal, false))
+$$;
+
+-- frmMain (an e-mail dropped on the main window): "EXEC FindRefIDAndRefTypeFromEmail <Email>" -> the homeowner contacts (RefType 24) and
+-- vendors (14) with that address: RefType, RefID, DisplayName.
+CREATE OR REPLACE FUNCTION FindRefIDAndRefTypeFromEmail(Email varchar) RETURNS TABLE (RefType integer, RefID integer, DisplayName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT 24, c.ContactID, COALESCE(c.DisplayName, trim(COALESCE(c.FirstName, '') || ' ' || COALESCE(c.LastName, '')))::varchar FROM Contacts c
+  WHERE NOT c.IsDeleted AND (lower(c.Email1) = lower($1) OR lower(c.Email2) = lower($1) OR lower(c.Email) = lower($1)
+    OR EXISTS (SELECT 1 FROM Emails e WHERE e.RefType = 24 AND e.RefID = c.ContactID AND NOT e.IsDeleted AND lower(e.Email) = lower($1)))
+  UNION
+  SELECT 14, v.VendorID, v.CompanyName::varchar FROM Vendors v WHERE NOT v.IsDeleted AND lower(v.Email) = lower($1)
+  ORDER BY 1, 2
+$$;
+
+-- frmMain (AP > Create Positive Pay File): "EXEC [LoadBanksForPP]" -> the banks that take positive pay files: BankID, Name, Branch, PPOutputType.
+CREATE OR REPLACE FUNCTION LoadBanksForPP() RETURNS SETOF Banks
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Banks b WHERE NOT b.IsDeleted AND NOT COALESCE(b.NoPositivePay, false) AND COALESCE(b.PPOutputType, 0) > 0 ORDER BY b.Name, b.Branch
+$$;
+
+-- frmMain / frmChangeOwnerWizard / the unit import: "EXEC GenerateNewAccountNumber <UnitID>, <OldAccountNumber>" -> the next account number
+-- of the home's association ("number|read only" where the association numbers its accounts itself).
+CREATE OR REPLACE FUNCTION GenerateNewAccountNumber(UnitID integer, OldAccountNumber varchar) RETURNS TABLE (AccountNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT (n.AccountNumber || '|' || CASE WHEN COALESCE(c.AccountNumbersRun, false) THEN '1' ELSE '0' END)::varchar
+  FROM Units u JOIN Clients c ON c.ClientID = u.ClientID, GetNextAvailableAccountNumber(u.ClientID, u.GroupID, u.UnitID) n
+  WHERE u.UnitID = $1
+$$;

@@ -83,3 +83,16 @@ CREATE TABLE IF NOT EXISTS LockboxDidNotProcess (
 );
 ALTER TABLE LockboxReports ADD COLUMN IF NOT EXISTS PostingDate timestamp;
 ALTER TABLE LockboxReports ADD COLUMN IF NOT EXISTS CreatedBy integer;
+
+-- Errors of the print jobs (ErrorReporting.PrintErrors, CreatePrintErrorLog).
+CREATE TABLE IF NOT EXISTS PrintErrorLog (
+  PrintErrorLogID serial PRIMARY KEY,
+  RefType integer, RefID integer, ErrorType integer, ErrorMessage text, StackTrace text, UserID integer,
+  MachineName varchar(100), MachineUser varchar(100),
+  LogDate timestamp NOT NULL DEFAULT LOCALTIMESTAMP
+);
+
+-- A document's bytes may be those kept with another document (Document.DocBlobID: the document row
+-- that holds them); Documents stands in 9-work-queues-columns.sql, loaded after this file.
+CREATE TABLE IF NOT EXISTS Documents (DocumentID serial PRIMARY KEY);
+ALTER TABLE Documents ADD COLUMN IF NOT EXISTS DocBlobID integer;
