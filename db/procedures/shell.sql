@@ -1717,3 +1717,36 @@ LANGUAGE sql STABLE AS $$
   FROM Units u JOIN Clients c ON c.ClientID = u.ClientID, GetNextAvailableAccountNumber(u.ClientID, u.GroupID, u.UnitID) n
   WHERE u.UnitID = $1
 $$;
+
+-- ===== Report category order, pictures, plat shapes =====
+
+-- frmCategoryOrder: "EXEC LoadClientAccountCategories <ClientID>" -> the account categories the association's accounts use (its own and the
+-- shared ones) with the order its reports list them in: AcctCategoryID, CategoryName, ReportDisplayOrder.
+CREATE OR REPLACE FUNCTION LoadClientAccountCategories(ClientID integer) RETURNS TABLE (AcctCategoryID integer, CategoryName varchar, ReportDisplayOrder integer)
+LANGUAGE sql STABLE AS $$
+  SELECT c.AcctCategoryID, c.CategoryName::varchar, COALESCE(o.ReportDisplayOrder, c.DisplayOrder, 0)
+  FROM AccountCategories c LEFT JOIN ClientAccountCategoryReportOrder o ON o.ClientID = $1 AND o.AcctCategoryID = c.AcctCategoryID
+  WHERE NOT c.IsDeleted AND (c.ClientID = $1 OR COALESCE(c.ClientID, 0) = 0)
+  ORDER BY 3, 2
+$$;
+
+-- frmCategoryOrder: "EXEC SaveReportCategoryOrder <AcctCategoryID>, <ClientID>, <Order>" keeps one category's place.
+CREATE OR REPLACE FUNCTION SaveReportCategoryOrder(AcctCategoryID integer, ClientID integer, ReportDisplayOrder integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO ClientAccountCategoryReportOrder (ClientID, AcctCategoryID, ReportDisplayOrder) VALUES ($2, $1, $3)
+  ON CONFLICT (ClientID, AcctCategoryID) DO UPDATE SET ReportDisplayOrder = EXCLUDED.ReportDisplayOrder
+$$;
+
+-- frmUnitDetailsNew / Functions: "EXEC LoadPicsAndRecs <PicRecType>, <RefType>, <RefID>, <NewestFirst 1|0>" -> the object's pictures
+-- (0) or recordings (1) (PicRec(row)), in their order or the newest first.
+CREATE OR REPLACE FUNCTION LoadPicsAndRecs(PicRecType integer, RefType integer, RefID integer, NewestFirst integer) RETURNS SETOF PicRecs
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM PicRecs p WHERE p.PicRecType = $1 AND p.RefType = $2 AND p.RefID = $3 AND NOT p.IsDeleted
+  ORDER BY CASE WHEN COALESCE($4, 0) <> 0 THEN -p.PicRecID ELSE p.DisplayOrder END, p.PicRecID
+$$;
+
+-- Functions.GetPolyDataFromID: "EXEC LoadPolyDataForID <ItemType>, <RefID>" -> the shape the object has on its group's plat map (a scalar).
+CREATE OR REPLACE FUNCTION LoadPolyDataForID(ItemType integer, RefID integer) RETURNS TABLE (PolyData text)
+LANGUAGE sql STABLE AS $$
+  SELECT m.PolyData::text FROM PlatMappings m WHERE m.ItemType = $1 AND m.RefID = $2 AND NOT COALESCE(m.IsDeleted, false) ORDER BY m.PolyID DESC LIMIT 1
+$$;

@@ -96,3 +96,11 @@ CREATE TABLE IF NOT EXISTS PrintErrorLog (
 -- that holds them); Documents stands in 9-work-queues-columns.sql, loaded after this file.
 CREATE TABLE IF NOT EXISTS Documents (DocumentID serial PRIMARY KEY);
 ALTER TABLE Documents ADD COLUMN IF NOT EXISTS DocBlobID integer;
+
+-- The order an association's reports list the account categories in (frmCategoryOrder).
+CREATE TABLE IF NOT EXISTS ClientAccountCategoryReportOrder (
+  ClientID integer NOT NULL,
+  AcctCategoryID integer NOT NULL,
+  ReportDisplayOrder integer NOT NULL DEFAULT 0,
+  PRIMARY KEY (ClientID, AcctCategoryID)
+);
