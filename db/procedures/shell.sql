@@ -1750,3 +1750,56 @@ CREATE OR REPLACE FUNCTION LoadPolyDataForID(ItemType integer, RefID integer) RE
 LANGUAGE sql STABLE AS $$
   SELECT m.PolyData::text FROM PlatMappings m WHERE m.ItemType = $1 AND m.RefID = $2 AND NOT COALESCE(m.IsDeleted, false) ORDER BY m.PolyID DESC LIMIT 1
 $$;
+
+-- ===== API change log, statements, letter e-mails =====
+
+-- Functions.LoadAPIChangeLog (ucDXAPIChangeLog): "EXEC GetAPIChangeLog <TableName>, <ID>" -> the API's changes to that record: ChangeDate,
+-- FieldName, OldValue, NewValue, Username, newest first.
+CREATE OR REPLACE FUNCTION GetAPIChangeLog(TableName varchar, ID integer) RETURNS SETOF APIChangeLog
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM APIChangeLog l WHERE lower(l.TableName) = lower($1) AND l.RefID = $2 ORDER BY l.ChangeDate DESC, l.ChangeID DESC
+$$;
+
+-- Functions (statement letters): "EXEC GetStatementData <UnitAccountID>, <FromDate>, <ToDate>" -> the account's charges and payments after
+-- the previous statement up to this one: Date, Description, Amount.
+CREATE OR REPLACE FUNCTION GetStatementData(UnitAccountID integer, FromDate timestamp, ToDate timestamp)
+RETURNS TABLE ("Date" timestamp, Description text, Amount numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT t.PostingDate, COALESCE(NULLIF(t.Description::text, ''), pc.LineItemDescription::text), t.Amount::numeric
+  FROM ARTransactions t LEFT JOIN PostingCodes pc ON pc.PostingCodeID = t.PostingCodeID
+  WHERE t.UnitAccountID = $1 AND NOT t.IsDeleted AND t.PostingDate > $2 AND t.PostingDate <= $3
+  ORDER BY t.PostingDate, t.ARTransactionID
+$$;
+
+-- The e-mail of a letter: the recipient (a homeowner contact 24, an owner account 13 (its primary owner), a vendor 14 or a client contact 25),
+-- the association's manager and the association.
+CREATE OR REPLACE FUNCTION shell_letter_email_parameters(RecipientType integer, RecipientID integer, ClientID integer, GroupID integer)
+RETURNS TABLE (RecipientEmail varchar, RecipientName varchar, ManagerName varchar, ManagerEmail varchar, ClientName varchar)
+LANGUAGE sql STABLE AS $$
+  WITH r AS (
+    SELECT COALESCE(NULLIF(c.Email1, ''), c.Email)::varchar AS Email, COALESCE(c.DisplayName, trim(COALESCE(c.FirstName, '') || ' ' || COALESCE(c.LastName, '')))::varchar AS Name
+    FROM Contacts c
+    WHERE ($1 = 24 AND c.ContactID = $2)
+       OR ($1 = 13 AND c.ContactID = (SELECT l.ContactID FROM LinkContactToUnitAccount l WHERE l.UnitAccountID = $2 AND NOT l.IsDeleted
+                                      ORDER BY l.IsPrimary DESC, l.ContactID LIMIT 1))
+    UNION ALL SELECT v.Email::varchar, v.CompanyName::varchar FROM Vendors v WHERE $1 = 14 AND v.VendorID = $2
+    UNION ALL SELECT NULL::varchar, cc.Name::varchar FROM ClientContacts cc WHERE $1 = 25 AND cc.ClientContactID = $2)
+  SELECT r.Email, r.Name, trim(COALESCE(e.FirstName, '') || ' ' || COALESCE(e.LastName, ''))::varchar, e.Email::varchar, cl.ClientName::varchar
+  FROM r LEFT JOIN Clients cl ON cl.ClientID = $3 LEFT JOIN Employees e ON e.EmployeeID = cl.ManagerID
+  LIMIT 1
+$$;
+
+-- Functions.GetEmailParameters / CaliberPrinting: "EXEC GetLetterEmailParameters <RecipientType>, <RecipientID>, <ClientID>, <GroupID>".
+CREATE OR REPLACE FUNCTION GetLetterEmailParameters(RecipientType integer, RecipientID integer, ClientID integer, GroupID integer)
+RETURNS TABLE (RecipientEmail varchar, RecipientName varchar, ManagerName varchar, ManagerEmail varchar, ClientName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM shell_letter_email_parameters($1, $2, $3, $4)
+$$;
+
+-- Functions.GetDelinquencyEmailParameters / CaliberPrinting: "EXEC GetDelinquencyLetterEmailParameters <RecipientType>, <RecipientID>,
+-- <ClientID>, <GroupID>" -> the same for a delinquency letter.
+CREATE OR REPLACE FUNCTION GetDelinquencyLetterEmailParameters(RecipientType integer, RecipientID integer, ClientID integer, GroupID integer)
+RETURNS TABLE (RecipientEmail varchar, RecipientName varchar, ManagerName varchar, ManagerEmail varchar, ClientName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM shell_letter_email_parameters($1, $2, $3, $4)
+$$;

@@ -104,3 +104,13 @@ CREATE TABLE IF NOT EXISTS ClientAccountCategoryReportOrder (
   ReportDisplayOrder integer NOT NULL DEFAULT 0,
   PRIMARY KEY (ClientID, AcctCategoryID)
 );
+
+-- The changes the API made to a record, field by field (ucDXAPIChangeLog, GetAPIChangeLog).
+CREATE TABLE IF NOT EXISTS APIChangeLog (
+  ChangeID serial PRIMARY KEY,
+  TableName varchar(100) NOT NULL,
+  RefID integer NOT NULL,
+  FieldName varchar(100), OldValue text, NewValue text,
+  APIUserID integer, Username varchar(100),
+  ChangeDate timestamp NOT NULL DEFAULT LOCALTIMESTAMP
+);
