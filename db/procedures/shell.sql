@@ -1803,3 +1803,100 @@ RETURNS TABLE (RecipientEmail varchar, RecipientName varchar, ManagerName varcha
 LANGUAGE sql STABLE AS $$
   SELECT * FROM shell_letter_email_parameters($1, $2, $3, $4)
 $$;
+
+-- ===== Custom file formats (UtilityClasses.CustomFile, frmCustomValidationOutput) =====
+
+-- CustomFile.Save: [SaveCustomFileOutput] @CustomFileID .. @UserID, @NewID out -> the format's id (also the scalar the caller reads).
+CREATE OR REPLACE FUNCTION SaveCustomFileOutput(CustomFileID integer, OutputName text, FileName text, AccountNumberType integer, Delimiter text,
+  UseDefaultHeaders boolean, HeadersEnabled boolean, HeaderString text, FootersEnabled boolean, FooterString text, LineReturnsEnabled boolean,
+  CustomExtension text, FileType integer, ExtType integer, IncludeBothOwners boolean, IncludePriorOwners boolean, ChildFileID integer,
+  VisibleToCustomer boolean, IsDeleted boolean, UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE($1, 0) > 0 THEN
+    UPDATE CustomFileOutputs o SET OutputName = $2, CustomFileName = $3, AccountNumberType = $4, Delimiter = $5, UseDefaultHeaders = $6,
+      HeadersEnabled = $7, HeaderString = $8, FootersEnabled = $9, FooterString = $10, LineReturnsEnabled = $11, CustomExtension = $12,
+      OutputType = $13, CustomFileType = $13, ExtensionType = $14, IncludeBothOwners = $15, IncludePriorOwners = $16, ChildFileID = $17,
+      VisibleToCustomer = $18, IsDeleted = $19, ModifiedBy = $20, LastModified = LOCALTIMESTAMP
+    WHERE o.CustomFileID = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO CustomFileOutputs (OutputName, CustomFileName, AccountNumberType, Delimiter, UseDefaultHeaders, HeadersEnabled, HeaderString,
+      FootersEnabled, FooterString, LineReturnsEnabled, CustomExtension, OutputType, CustomFileType, ExtensionType, IncludeBothOwners,
+      IncludePriorOwners, ChildFileID, VisibleToCustomer, IsDeleted, ModifiedBy, LastModified)
+    VALUES ($2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, $13, $14, $15, $16, $17, $18, $19, $20, LOCALTIMESTAMP)
+    RETURNING CustomFileOutputs.CustomFileID INTO NewID;
+  END IF;
+END $$;
+
+-- CustomFile / frmMain: [LoadCustomOutputWithID] @CustomFileID -> the format's row (CustomFile(row)).
+CREATE OR REPLACE FUNCTION LoadCustomOutputWithID(CustomFileID integer) RETURNS SETOF CustomFileOutputs
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM CustomFileOutputs o WHERE o.CustomFileID = $1
+$$;
+
+-- frmCustomValidationOutput: [LoadCustomStopFiles] -> the stop file formats (type 3) a validation file may name.
+CREATE OR REPLACE FUNCTION LoadCustomStopFiles() RETURNS SETOF CustomFileOutputs
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM CustomFileOutputs o WHERE o.CustomFileType = 3 AND NOT o.IsDeleted ORDER BY o.OutputName
+$$;
+
+-- frmCustomValidationOutput: [LoadCustomFileColumns] @OutputType, @Defaults -> the columns a format may hold: CustomColumnID, ColumnName,
+-- Description, DataColumnName, IsDefault (with @Defaults the default ones too, else those that are not).
+CREATE OR REPLACE FUNCTION LoadCustomFileColumns(OutputType integer, Defaults boolean)
+RETURNS TABLE (CustomColumnID integer, ColumnName text, Description text, DataColumnName text, IsDefault boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT c.CustomColumnID, c.ColumnName, c.Description, c.DataColumnName, c.IsDefault FROM CustomFileColumns c
+  WHERE NOT c.IsDeleted AND (COALESCE($2, false) OR NOT c.IsDefault) ORDER BY c.ColumnName
+$$;
+
+-- CustomFileColumn.Save: [SaveCustomFileColumn] @CustomColumnID, @ColumnName, @Description, @DataColumnName, @UserID, @IsDeleted, @NewID -> id.
+CREATE OR REPLACE FUNCTION SaveCustomFileColumn(CustomColumnID integer, ColumnName text, Description text, DataColumnName text, UserID integer,
+  IsDeleted boolean, INOUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE($1, 0) > 0 THEN
+    UPDATE CustomFileColumns c SET ColumnName = $2, Description = $3, DataColumnName = $4, ModifiedBy = $5, LastModified = LOCALTIMESTAMP, IsDeleted = $6
+    WHERE c.CustomColumnID = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO CustomFileColumns (ColumnName, Description, DataColumnName, ModifiedBy, LastModified, IsDeleted) VALUES ($2, $3, $4, $5, LOCALTIMESTAMP, $6)
+    RETURNING CustomFileColumns.CustomColumnID INTO NewID;
+  END IF;
+END $$;
+
+-- The settings of a format's columns with each column's names (CustomFileColumnSetting(row)).
+CREATE OR REPLACE VIEW CustomFileColumnSettingDetail AS
+  SELECT s.*, c.ColumnName, c.DataColumnName, c.Description, c.IsDefault
+  FROM CustomFileColumnSettings s JOIN CustomFileColumns c ON c.CustomColumnID = s.CustomColumnID;
+
+-- CustomFile.loadColumns / frmCustomValidationOutput: [LoadAllCustomFileColumnSettings] @FileID -> the format's columns, in position order.
+CREATE OR REPLACE FUNCTION LoadAllCustomFileColumnSettings(FileID integer) RETURNS SETOF CustomFileColumnSettingDetail
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM CustomFileColumnSettingDetail s WHERE s.FileID = $1 AND NOT s.IsDeleted ORDER BY s.ColumnPositionID, s.CustomFileColumnID
+$$;
+
+-- CustomFileColumn: [LoadCustomFileColumnSettings] @ColumnID, @FileID -> the column's settings in that format.
+CREATE OR REPLACE FUNCTION LoadCustomFileColumnSettings(ColumnID integer, FileID integer) RETURNS SETOF CustomFileColumnSettingDetail
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM CustomFileColumnSettingDetail s WHERE s.CustomColumnID = $1 AND s.FileID = $2 AND NOT s.IsDeleted ORDER BY s.CustomFileColumnID
+$$;
+
+-- CustomFileColumnSetting.Save: [SaveCustomFileColumnSettings] @ColumnSettingsID .. @IsDeleted, @NewID (in/out) -> the settings' id.
+CREATE OR REPLACE FUNCTION SaveCustomFileColumnSettings(ColumnSettingsID integer, CustomColumnID integer, FileID integer, FieldLengthType integer,
+  FieldLength integer, FillChar text, FillType integer, DblQuote boolean, ColumnPositionID integer, TransformType integer, ParsingExpression text,
+  FormattedOutput text, AllowSpecialChars boolean, InsertDecimal boolean, UserID integer, IsDeleted boolean, INOUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE($1, 0) > 0 THEN
+    UPDATE CustomFileColumnSettings s SET CustomColumnID = $2, FileID = $3, FieldLengthType = $4, FieldLength = $5, FillChar = $6, FillType = $7,
+      DblQuote = $8, ColumnPositionID = $9, TransformType = $10, ParsingExpression = $11, FormattedOutput = $12, AllowSpecialChars = $13,
+      InsertDecimal = $14, ModifiedBy = $15, LastModified = LOCALTIMESTAMP, IsDeleted = $16
+    WHERE s.CustomFileColumnID = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO CustomFileColumnSettings (CustomColumnID, FileID, FieldLengthType, FieldLength, FillChar, FillType, DblQuote, ColumnPositionID,
+      TransformType, ParsingExpression, FormattedOutput, AllowSpecialChars, InsertDecimal, ModifiedBy, LastModified, IsDeleted)
+    VALUES ($2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, $14, $15, LOCALTIMESTAMP, $16) RETURNING CustomFileColumnSettings.CustomFileColumnID INTO NewID;
+  END IF;
+END $$;

@@ -114,3 +114,41 @@ CREATE TABLE IF NOT EXISTS APIChangeLog (
   APIUserID integer, Username varchar(100),
   ChangeDate timestamp NOT NULL DEFAULT LOCALTIMESTAMP
 );
+
+-- A custom file format whole (UtilityClasses.CustomFile: SaveCustomFileOutput, LoadCustomOutputWithID);
+-- its columns' catalog and each format's column settings.
+ALTER TABLE CustomFileOutputs ADD COLUMN IF NOT EXISTS CustomFileName text;
+ALTER TABLE CustomFileOutputs ADD COLUMN IF NOT EXISTS AccountNumberType integer NOT NULL DEFAULT 0;
+ALTER TABLE CustomFileOutputs ADD COLUMN IF NOT EXISTS Delimiter text;
+ALTER TABLE CustomFileOutputs ADD COLUMN IF NOT EXISTS UseDefaultHeaders boolean NOT NULL DEFAULT false;
+ALTER TABLE CustomFileOutputs ADD COLUMN IF NOT EXISTS HeadersEnabled boolean NOT NULL DEFAULT false;
+ALTER TABLE CustomFileOutputs ADD COLUMN IF NOT EXISTS HeaderString text;
+ALTER TABLE CustomFileOutputs ADD COLUMN IF NOT EXISTS FootersEnabled boolean NOT NULL DEFAULT false;
+ALTER TABLE CustomFileOutputs ADD COLUMN IF NOT EXISTS FooterString text;
+ALTER TABLE CustomFileOutputs ADD COLUMN IF NOT EXISTS LineReturnsEnabled boolean NOT NULL DEFAULT false;
+ALTER TABLE CustomFileOutputs ADD COLUMN IF NOT EXISTS CustomExtension text;
+ALTER TABLE CustomFileOutputs ADD COLUMN IF NOT EXISTS CustomFileType integer NOT NULL DEFAULT 0;
+ALTER TABLE CustomFileOutputs ADD COLUMN IF NOT EXISTS ExtensionType integer NOT NULL DEFAULT 0;
+ALTER TABLE CustomFileOutputs ADD COLUMN IF NOT EXISTS IncludeBothOwners boolean NOT NULL DEFAULT false;
+ALTER TABLE CustomFileOutputs ADD COLUMN IF NOT EXISTS IncludePriorOwners boolean NOT NULL DEFAULT false;
+ALTER TABLE CustomFileOutputs ADD COLUMN IF NOT EXISTS ChildFileID integer NOT NULL DEFAULT 0;
+ALTER TABLE CustomFileOutputs ADD COLUMN IF NOT EXISTS ModifiedBy integer;
+ALTER TABLE CustomFileOutputs ADD COLUMN IF NOT EXISTS LastModified timestamp;
+
+CREATE TABLE IF NOT EXISTS CustomFileColumns (
+  CustomColumnID serial PRIMARY KEY,
+  ColumnName text, Description text, DataColumnName text,
+  IsDefault boolean NOT NULL DEFAULT false,
+  ModifiedBy integer, LastModified timestamp,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
+
+CREATE TABLE IF NOT EXISTS CustomFileColumnSettings (
+  CustomFileColumnID serial PRIMARY KEY,
+  CustomColumnID integer NOT NULL, FileID integer NOT NULL,
+  FieldLengthType integer NOT NULL DEFAULT 0, FieldLength integer NOT NULL DEFAULT 0, FillChar text, FillType integer NOT NULL DEFAULT 0,
+  DblQuote boolean NOT NULL DEFAULT false, ColumnPositionID integer NOT NULL DEFAULT 0, TransformType integer NOT NULL DEFAULT 0,
+  ParsingExpression text, FormattedOutput text, AllowSpecialChars boolean NOT NULL DEFAULT false, InsertDecimal boolean NOT NULL DEFAULT false,
+  ModifiedBy integer, LastModified timestamp,
+  IsDeleted boolean NOT NULL DEFAULT false
+);
