@@ -1900,3 +1900,38 @@ BEGIN
     VALUES ($2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, $14, $15, LOCALTIMESTAMP, $16) RETURNING CustomFileColumnSettings.CustomFileColumnID INTO NewID;
   END IF;
 END $$;
+
+-- ===== Delinquency stage order, interest runs =====
+
+-- frmMain (delinquency run, super advance) / frmConfigDelinquencyStageOrder: "EXEC [LoadDelinquencyStagesForProcessOrder]" -> every
+-- process's stages in the company's order: StageID, ProcessID, ProcessName, StageName, StageCode ...
+CREATE OR REPLACE FUNCTION LoadDelinquencyStagesForProcessOrder()
+RETURNS TABLE (StageID integer, ProcessID integer, ProcessName varchar, StageName varchar, StageCode varchar, DisplayOrder integer, MasterDisplayOrder integer)
+LANGUAGE sql STABLE AS $$
+  SELECT s.StageID, s.ProcessID, p.ProcessName::varchar, s.StageName::varchar, s.StageCode::varchar, s.DisplayOrder, s.MasterDisplayOrder
+  FROM DelinquencyStages s JOIN DelinquencyProcesses p ON p.ProcessID = s.ProcessID AND NOT p.IsDeleted
+  WHERE NOT COALESCE(s.IsDeleted, false)
+  ORDER BY COALESCE(s.MasterDisplayOrder, 2147483647), p.ProcessOrder, p.ProcessName, s.DisplayOrder, s.StageID
+$$;
+
+-- frmMain (AR > Run Interest) / frmConfigureRunInterestProcesses / frmConfigureInterestProcess: "EXEC LoadRunInterestProcesses" -> the
+-- global interest run processes: RunProcessID, ProcessName, Description, LastRun.
+CREATE OR REPLACE FUNCTION LoadRunInterestProcesses() RETURNS SETOF InterestRunProcesses
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM InterestRunProcesses r WHERE NOT r.IsDeleted ORDER BY r.ProcessName, r.RunProcessID
+$$;
+
+-- frmMain: "EXEC LoadClientIDsLinkedToInterestRunProcessID <RunProcessID>" -> the associations whose interest processes the run includes.
+CREATE OR REPLACE FUNCTION LoadClientIDsLinkedToInterestRunProcessID(RunProcessID integer) RETURNS TABLE (ClientID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT DISTINCT p.ClientID FROM LinkInterestProcessToInterestRunProcess l JOIN InterestProcesses p ON p.ProcessID = l.ProcessID AND NOT p.IsDeleted
+  WHERE l.RunProcessID = $1 ORDER BY p.ClientID
+$$;
+
+-- frmMain: "EXEC LoadInterestProcessesForClientsList <'12|40|7'>" -> the interest processes of those associations: ProcessID, ClientID.
+CREATE OR REPLACE FUNCTION LoadInterestProcessesForClientsList(ClientIDs varchar) RETURNS TABLE (ProcessID integer, ClientID integer, ProcessName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT p.ProcessID, p.ClientID, p.ProcessName::varchar FROM InterestProcesses p
+  WHERE NOT p.IsDeleted AND p.ClientID::text = ANY (string_to_array(COALESCE($1, ''), '|'))
+  ORDER BY p.ClientID, p.ProcessID
+$$;
