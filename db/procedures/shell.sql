@@ -1935,3 +1935,56 @@ LANGUAGE sql STABLE AS $$
   WHERE NOT p.IsDeleted AND p.ClientID::text = ANY (string_to_array(COALESCE($1, ''), '|'))
   ORDER BY p.ClientID, p.ProcessID
 $$;
+
+-- ===== 1099 and 1096 (frmMain, AP menu) =====
+
+-- What an association paid each vendor that takes a 1099 in a period: its payments to the vendor (PayeeType 14), not voided, and the
+-- vendor's 1099 adjustments of the period.
+CREATE OR REPLACE FUNCTION shell_vendor_1099_amounts(ClientID integer, PeriodStart timestamp, PeriodEnd timestamp)
+RETURNS TABLE (VendorID integer, Amount numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT x.VendorID, sum(x.Amount)::numeric FROM (
+    SELECT p.PayeeID AS VendorID, p.Amount FROM Payments p
+    WHERE p.ClientID = $1 AND p.PayeeType = 14 AND NOT p.IsDeleted AND NOT COALESCE(p.Voided, false) AND p.PaymentDate >= $2 AND p.PaymentDate < $3 + interval '1 day'
+    UNION ALL
+    SELECT a.VendorID, a.Amount FROM Vendor1099 a
+    WHERE a.ClientID = $1 AND NOT a.IsDeleted AND a.PostingDate >= $2 AND a.PostingDate < $3 + interval '1 day') x
+  JOIN Vendors v ON v.VendorID = x.VendorID AND v.Requires1099 AND NOT v.IsDeleted
+  GROUP BY x.VendorID
+$$;
+
+-- frmMain (AP > 1099 output): [GetVendor1099Data] @ClientID, @TreatCDInvoicesAsStandard, @PeriodStart, @PeriodEnd -> a row per vendor paid in the
+-- period that takes a 1099: the vendor (recipient), its 1099 type and amount, and the association (payer).
+CREATE OR REPLACE FUNCTION GetVendor1099Data(ClientID integer, TreatCDInvoicesAsStandard boolean, PeriodStart timestamp, PeriodEnd timestamp)
+RETURNS TABLE (ClientID integer, VendorID integer, CompanyName varchar, DBA varchar, Type1099 integer, Amount numeric, FederalTaxID varchar,
+  IsSoleProprietor boolean, SoleProprietorName varchar, SSNum varchar, RemitAddress1 varchar, RemitAddress2 varchar, RemitCity varchar,
+  RemitState varchar, RemitZip varchar, RemitCountry varchar, LegalName varchar, EIN varchar, StateTaxID varchar, BillingAddress1 varchar,
+  BillingAddress2 varchar, BillingCity varchar, BillingState varchar, BillingZip varchar, BillingCountry varchar, BillingPhone varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, v.VendorID, v.CompanyName::varchar, v.DBA::varchar, COALESCE(v.Type1099, 0), a.Amount,
+    COALESCE(NULLIF(v.FedTaxID::text, ''), v.EIN::text)::varchar, COALESCE(v.IsSoleProprietor, false), v.SoleProprietorName::varchar, v.SSNum::varchar,
+    COALESCE(NULLIF(v.RemitAddress1::text, ''), v.Address1::text)::varchar, CASE WHEN COALESCE(v.RemitAddress1::text, '') <> '' THEN v.RemitAddress2::text ELSE v.Address2::text END::varchar,
+    COALESCE(NULLIF(v.RemitCity::text, ''), v.City::text)::varchar, COALESCE(NULLIF(v.RemitState::text, ''), v.State::text)::varchar,
+    COALESCE(NULLIF(v.RemitZip::text, ''), v.Zip::text)::varchar, COALESCE(NULLIF(v.RemitCountry::text, ''), v.Country::text)::varchar,
+    c.LegalName::varchar, c.EIN::varchar, c.StateTaxID::varchar, c.BillingAddress1::varchar, c.BillingAddress2::varchar, c.BillingCity::varchar,
+    c.BillingState::varchar, c.BillingZip::varchar, c.BillingCountry::varchar, c.BillingPhone::varchar
+  FROM shell_vendor_1099_amounts($1, $3, $4) a JOIN Vendors v ON v.VendorID = a.VendorID JOIN Clients c ON c.ClientID = $1
+  ORDER BY v.CompanyName
+$$;
+
+-- frmMain (AP > 1096 output): [GetVendor1096Data] @ClientID, @TreatCDInvoicesAsStandard, @PeriodStartDate, @PeriodEndDate -> the association's
+-- 1096 summary per form (DocType 1 1099-NEC, 2 1099-MISC): TotalForms, TotalAmount, the association as filer and the 1096 printer's offsets.
+CREATE OR REPLACE FUNCTION GetVendor1096Data(ClientID integer, TreatCDInvoicesAsStandard boolean, PeriodStartDate timestamp, PeriodEndDate timestamp)
+RETURNS TABLE (ClientID integer, DocType integer, TotalForms integer, TotalAmount numeric, LegalName varchar, EIN varchar, BillingAddress1 varchar,
+  BillingAddress2 varchar, BillingCity varchar, BillingState varchar, BillingZip varchar, BillingCountry varchar, AdjUpDown numeric, AdjRightLeft numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, t.DocType, count(*)::integer, sum(d.Amount)::numeric, c.LegalName::varchar, c.EIN::varchar, c.BillingAddress1::varchar,
+    c.BillingAddress2::varchar, c.BillingCity::varchar, c.BillingState::varchar, c.BillingZip::varchar, c.BillingCountry::varchar,
+    (SELECT s.AdjUpDown FROM PrinterSettings s WHERE s.DocType = 3 ORDER BY s.PrinterSettingID LIMIT 1)::numeric,
+    (SELECT s.AdjRightLeft FROM PrinterSettings s WHERE s.DocType = 3 ORDER BY s.PrinterSettingID LIMIT 1)::numeric
+  FROM GetVendor1099Data($1, $2, $3, $4) d
+  CROSS JOIN LATERAL (SELECT CASE WHEN d.Type1099 = 0 THEN 1 ELSE 2 END AS DocType) t
+  JOIN Clients c ON c.ClientID = d.ClientID
+  GROUP BY c.ClientID, t.DocType, c.LegalName, c.EIN, c.BillingAddress1, c.BillingAddress2, c.BillingCity, c.BillingState, c.BillingZip, c.BillingCountry
+  ORDER BY t.DocType
+$$;
