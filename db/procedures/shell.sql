@@ -1988,3 +1988,47 @@ LANGUAGE sql STABLE AS $$
   GROUP BY c.ClientID, t.DocType, c.LegalName, c.EIN, c.BillingAddress1, c.BillingAddress2, c.BillingCity, c.BillingState, c.BillingZip, c.BillingCountry
   ORDER BY t.DocType
 $$;
+
+-- ===== ACH files (frmMain, frmBankManagement) =====
+
+-- frmBankManagement / frmMain (AR > ACH file): "EXEC GetACHClientsPerBank <BankID>" -> the associations with homeowner ACH plans drafted
+-- through the bank, once for the plans set up in the program and once for those from the web site (FromWeb): ClientID, ClientName, EIN,
+-- ACHCount, BankAccountNumber (the association's ACH account), Active, IsTrainingClient.
+CREATE OR REPLACE FUNCTION GetACHClientsPerBank(BankID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, EIN varchar, FromWeb boolean, ACHCount integer, BankAccountNumber varchar, Active boolean,
+  IsTrainingClient boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT p.ClientID, p.ClientName, p.EIN, COALESCE(p.FromWeb, false), count(*)::integer,
+    (SELECT a.BankAccountNumber FROM Accounts a WHERE a.ClientID = p.ClientID AND a.BankID = $1 AND a.ACHAccount AND NOT a.IsDeleted ORDER BY a.AccountID LIMIT 1)::varchar,
+    bool_or(p.Active), COALESCE((SELECT c.IsTrainingClient FROM Clients c WHERE c.ClientID = p.ClientID), false)
+  FROM ach_plans($1, NULL, 0) p
+  GROUP BY p.ClientID, p.ClientName, p.EIN, COALESCE(p.FromWeb, false)
+  ORDER BY p.ClientName, 4
+$$;
+
+-- The AP payments made by ACH (PaymentType 7) from accounts at the bank up to a date that are in no ACH batch yet, with the payee's ACH
+-- bank details.
+CREATE OR REPLACE FUNCTION GetOutgoingACHClientItemsPerBank(BankID integer, EndDate timestamp)
+RETURNS TABLE (PaymentID integer, ClientID integer, ClientName varchar, EIN varchar, PayeeID integer, PayeeType integer, PayeeName varchar, Amount numeric,
+  PaymentDate timestamp, ACHRoutingNumber varchar, ACHAccountNumber varchar, ACHDisplayName varchar, ACHIdentifier varchar, ACHCompanyID varchar,
+  BankAccountNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT p.PaymentID, c.ClientID, c.ClientName::varchar, c.EIN::varchar, p.PayeeID, p.PayeeType, p.PayeeName::varchar, p.Amount::numeric, p.PaymentDate,
+    v.ACHRoutingNumber::varchar, v.ACHAccountNumber::varchar, COALESCE(NULLIF(v.CheckDisplayName::text, ''), p.PayeeName::text)::varchar,
+    COALESCE(NULLIF(v.VendorCode::text, ''), p.PayeeID::text)::varchar, a.ACHCompanyIDString::varchar, a.BankAccountNumber::varchar
+  FROM Payments p JOIN Accounts a ON a.AccountID = p.AccountID AND a.BankID = $1
+  JOIN Clients c ON c.ClientID = p.ClientID
+  LEFT JOIN Vendors v ON p.PayeeType = 14 AND v.VendorID = p.PayeeID
+  WHERE p.PaymentType = 7 AND NOT p.IsDeleted AND NOT COALESCE(p.Voided, false) AND p.PaymentDate < $2 + interval '1 day'
+    AND NOT EXISTS (SELECT 1 FROM PaymentACHBatchItems i WHERE i.PaymentID = p.PaymentID AND NOT i.IsDeleted)
+  ORDER BY c.ClientName, p.PaymentDate, p.PaymentID
+$$;
+
+-- frmMain (AP > outgoing ACH file): "EXEC GetOutgoingACHClientsPerBank <BankID>, <EndDate>" -> the associations with such payments.
+CREATE OR REPLACE FUNCTION GetOutgoingACHClientsPerBank(BankID integer, EndDate timestamp)
+RETURNS TABLE (ClientID integer, ClientName varchar, EIN varchar, Active boolean, PaymentCount integer, Amount numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT i.ClientID, i.ClientName, i.EIN, NOT COALESCE(c.InActive, false), count(*)::integer, sum(i.Amount)
+  FROM GetOutgoingACHClientItemsPerBank($1, $2) i JOIN Clients c ON c.ClientID = i.ClientID
+  GROUP BY i.ClientID, i.ClientName, i.EIN, c.InActive ORDER BY i.ClientName
+$$;
