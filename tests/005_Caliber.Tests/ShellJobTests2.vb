@@ -126,4 +126,115 @@ Public Class ShellJobTests2
         Assert.All(g.AllUnits.Cast(Of Common_Objects.Unit), Sub(u) Assert.Equal("Springfield", u.City))
     End Sub
 
+    ' Labor, materials and services (frmMaintenanceCompany, AP menu): a saved material is listed by
+    ' the form with its part number and price.
+    <Fact>
+    Public Sub MaintenanceCompany_ASavedMaterialIsListed()
+        Dim er As String = ""
+        Dim m As New Common_Objects.Material() With {.PartNumber = "FLT-20", .Description = "Pool filter cartridge", .UnitPrice = 42.5D}
+        Assert.True(m.Save(er), er)
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmMaintenanceCompany()
+                        f.Show()
+                        Dim grid = CType(Member(f, "dgMaterials"), DataGridView)
+                        Dim row As DataGridViewRow = grid.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells(0).Value) = "FLT-20")
+                        Assert.Equal("Pool filter cartridge", CStr(row.Cells(1).Value))
+                        Assert.Equal(42.5D, CType(row.Tag, Common_Objects.Material).UnitPrice)
+                    End Using
+                End Sub)
+    End Sub
+
+    ' Vendor contacts (APClasses.Vendor, the vendor's information and the maintenance company): a
+    ' saved contact is the vendor's primary contact when its contacts load, before the others.
+    <Fact>
+    Public Sub Vendor_ASavedPrimaryContactLoadsFirst()
+        Dim er As String = ""
+        Dim d = mDB.Data
+        For Each c In {New APClasses.VendorContact(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.VendorID = 2, .Name = "Alex Young"},
+                       New APClasses.VendorContact(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.VendorID = 2, .Name = "Sam Patel", .IsPrimary = True}}
+            Assert.True(c.Save(er), er)
+        Next
+        Dim v As New APClasses.Vendor(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.VendorID = 2}
+        v.LoadVendorContacts(er)
+        Assert.Equal({"Sam Patel", "Alex Young"}, v.Contacts.Select(Function(c) c.Name).ToArray())
+    End Sub
+
+    ' Custom file formats (UtilityClasses.CustomFile, frmCustomValidationOutput): a saved format
+    ' with one of the catalog's columns is read back whole by its ID, the column with its settings.
+    <Fact>
+    Public Sub CustomFile_ASavedFormatLoadsBackWithItsColumn()
+        Dim er As String = ""
+        Dim cdp As New UtilityClasses.CaliberDataProperties(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType)
+        Dim cf As New UtilityClasses.CustomFile(1, cdp) With {.OutputName = "Bank validation", .FileName = "valid.csv", .Delimiter = ",",
+                                                          .HeaderString = "", .FooterString = "", .customExtension = ""}
+        cf.Columns.Add(New UtilityClasses.CustomFileColumnSetting(cdp, 1) With {.CustomColumnID = 1, .FieldLength = 12, .FillChar = "0",
+                                                                              .ParsingExpression = "", .FormattedOutput = ""})
+        Assert.True(cf.Save(er), er)
+        Assert.True(cf.CustomFileID > 0)
+        Dim back As New UtilityClasses.CustomFile(cf.CustomFileID, 1, cdp)
+        Assert.Equal("Bank validation", back.OutputName)
+        Assert.Equal("valid.csv", back.FileName)
+        Dim c0 = back.Columns.Single()
+        Assert.Equal("Account", c0.ColumnName)
+        Assert.Equal(12, c0.FieldLength)
+    End Sub
+
+    ' Documents kept in the database (CommonClasses.Document): a new document's bytes are uploaded
+    ' with it and come back when it is opened; a second document naming the same bytes shares them.
+    <Fact>
+    Public Sub Document_TheSavedBytesComeBackAndCanBeShared()
+        Dim er As String = ""
+        Dim bytes As Byte() = Text.Encoding.ASCII.GetBytes("minutes of the January board meeting")
+        Dim doc As New CommonClasses.Document With {.ItemID = 1, .ItemType = 1, .DocTitle = "Minutes", .DocPath = "minutes.txt", .Extension = "txt",
+                                                    .AddedBy = "manager", .Bin = bytes}
+        Assert.True(doc.Save(Cp, er), er)
+        Assert.True(doc.ID > 0)
+        Assert.Equal(doc.ID, doc.DocBlobID)
+        Dim back As Byte() = Nothing
+        Dim id As Integer = doc.ID
+        Assert.True(mDB.Data.DownloadObject(back, "Documents", "DocumentID", "DocBlob", id, er), er)
+        Assert.Equal(bytes, back)
+
+        Dim copy As New CommonClasses.Document With {.ItemID = 2, .ItemType = 1, .DocTitle = "Minutes", .DocPath = "minutes.txt", .Extension = "txt",
+                                                     .AddedBy = "manager", .DocBlobID = doc.ID}
+        Assert.True(copy.Save(Cp, er), er)
+        id = copy.ID
+        Assert.True(mDB.Data.DownloadObject(back, "Documents", "DocumentID", "DocBlob", id, er), er)
+        Assert.Equal(bytes, back)
+    End Sub
+
+    ' Letters by e-mail (Functions.GetEmailParameters): an owner account's letter goes to its
+    ' primary owner, from the association's manager.
+    <Fact>
+    Public Sub LetterEmail_AnAccountsLetterGoesToItsPrimaryOwnerFromTheManager()
+        Dim args As Object() = {AlmeVo.Enums.ObjectTypes.UnitAccount, 2, 1, 1, "", "", "", "", ""}
+        GetType(Caliber.frmMain).Assembly.GetType("Caliber.Functions").GetMethod("GetEmailParameters").Invoke(Nothing, args)
+        Assert.Equal({"ana.silva@example.com", "Ana Silva", "Maria Lopez", "maria.lopez@example.com", "Willow Creek HOA"}, args.Skip(4).Cast(Of String).ToArray())
+    End Sub
+
+    ' New owner accounts (frmMain.GenerateNewAccountNumber, used by the unit import and the account
+    ' entry): the next number after the association's last account.
+    <Fact>
+    Public Sub NewAccountNumber_FollowsTheAssociationsLastAccount()
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmMain()
+                        Assert.Equal("WCH-0004", f.GenerateNewAccountNumber(1))
+                    End Using
+                End Sub)
+    End Sub
+
+    ' Web site logins (Functions.GenerateUIDPasswordForContact): a contact's person gets a user name
+    ' from the name, made unique among the logins, and a password.
+    <Fact>
+    Public Sub WebLogin_AGeneratedUserNameIsUniqueAmongTheLogins()
+        Dim er As String = ""
+        Assert.True(mDB.Data.ExecuteSQL("INSERT INTO Logins (Username, Password, UserType, RefID) VALUES ('jcarter', '', 24, 99)", er), er)
+        Dim args As Object() = {1, 1, "", "", ""}
+        Dim ok = CBool(GetType(Caliber.frmMain).Assembly.GetType("Caliber.Functions").GetMethod("GenerateUIDPasswordForContact").Invoke(Nothing, args))
+        Assert.True(ok)
+        Assert.Equal("jcarter1", CStr(args(2)))
+        Assert.Equal(8, CStr(args(3)).Length)
+        Assert.NotEqual(CStr(args(3)), CStr(args(4)))
+    End Sub
+
 End Class
