@@ -913,3 +913,1129 @@ LANGUAGE sql STABLE AS $$
   SELECT s.ID, s.SearchTypeName, t.ID, t.CFDisplayName, t.CFDataType, NULL::integer, NULL::text, NULL::integer, NULL::integer
   FROM CFSearchTypes s JOIN CFTypes t ON t.CFSearchTypeID = s.ID AND NOT t.IsDeleted WHERE NOT s.IsDeleted ORDER BY s.SearchTypeName, t.CFDisplayName
 $$;
+
+-- ===== Homes, posting codes =====
+
+-- DataCore.Units.LoadFull (drive order, unit selection): "EXEC LoadFull_Units <GroupID>" -> the group's homes, whole rows (Unit(row)).
+CREATE OR REPLACE FUNCTION LoadFull_Units(GroupID integer) RETURNS SETOF UnitDetail
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM UnitDetail u WHERE u.GroupID = $1 AND NOT u.IsDeleted ORDER BY u.DriveOrder, u.LotNumber, u.UnitID
+$$;
+
+-- Functions.GetPostingCodeFromID and the posting screens: "EXEC LoadPostingCode <PostingCodeID>" -> the code's row.
+CREATE OR REPLACE FUNCTION LoadPostingCode(PostingCodeID integer) RETURNS SETOF PostingCodeDetail
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM PostingCodeDetail pc WHERE pc.PostingCodeID = $1
+$$;
+
+-- CaliberData.PostingCode.Save: SavePostingCode @PostingCodeID .. @UserID, @NewID out (last) adds or changes a posting code.
+CREATE OR REPLACE FUNCTION SavePostingCode(PostingCodeID integer, PostingCode varchar, LineItemDescription varchar, DescriptionOfUse text,
+  ACHFlag boolean, DebitGLAcctID integer, CreditGLAcctID integer, Type integer, CostCenterID integer, ClientID integer, Precedence integer,
+  LockboxFlag boolean, RentsReceivedType boolean, RentalMgmtFeeCalculation boolean, LockboxCode varchar, AutoApplyFlag boolean,
+  SystemHidden boolean, PaymentPostingCodeID integer, ApplicationPrecedence integer, AvoidApTransactions integer, UserID integer,
+  OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE($1, 0) > 0 THEN
+    UPDATE PostingCodes p SET PostingCode = $2, LineItemDescription = $3, DescriptionOfUse = $4, ACHFlag = $5, DebitGLAcctID = $6,
+      CreditGLAcctID = $7, Type = $8, CostCenterID = $9, ClientID = $10, Precedence = $11, LockboxFlag = $12, RentsReceivedType = $13,
+      RentalMgmtFeeCalculation = $14, LockboxCode = $15, AutoApplyFlag = $16, SystemHidden = $17, PaymentPostingCodeID = $18,
+      ApplicationPrecedence = $19, AvoidApTransactions = COALESCE($20, 0) <> 0, ModifiedBy = $21, LastModified = now()
+    WHERE p.PostingCodeID = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO PostingCodes (PostingCode, LineItemDescription, DescriptionOfUse, ACHFlag, DebitGLAcctID, CreditGLAcctID, Type, CostCenterID,
+      ClientID, Precedence, LockboxFlag, RentsReceivedType, RentalMgmtFeeCalculation, LockboxCode, AutoApplyFlag, SystemHidden,
+      PaymentPostingCodeID, ApplicationPrecedence, AvoidApTransactions, CreatedBy, LastModified)
+    VALUES ($2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, $14, $15, $16, $17, $18, $19, COALESCE($20, 0) <> 0, $21, now())
+    RETURNING PostingCodes.PostingCodeID INTO NewID;
+  END IF;
+END $$;
+
+-- CaliberData.PostingCode.Save: "EXEC CPG_SetPostingCode <PostingCodeID>, <PaymentGateway 1|0>" marks the code for the payment gateway.
+CREATE OR REPLACE FUNCTION CPG_SetPostingCode(PostingCodeID integer, PaymentGateway integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE PostingCodes p SET PaymentGateway = COALESCE($2, 0) <> 0 WHERE p.PostingCodeID = $1
+$$;
+
+-- ===== Demo data, field codes =====
+
+-- frmEditDemoData / frmLayoutObjectEditor / frmTemplatesCE: "EXEC LoadFieldCodes <Type>" -> the field codes of one use
+-- (0 violation, 1 work order, 2 delinquency, 3 miscellaneous, 4 architectural), all of them for -1.
+CREATE OR REPLACE FUNCTION LoadFieldCodes(Type integer) RETURNS SETOF FieldCodes
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM FieldCodes f WHERE NOT f.IsDeleted AND CASE $1 WHEN 0 THEN f.Violation WHEN 1 THEN f.WorkOrder WHEN 2 THEN f.Delinquency
+    WHEN 3 THEN f.Miscellaneous WHEN 4 THEN f.Architectural ELSE true END
+  ORDER BY f.Code
+$$;
+
+-- frmEditDemoData: "EXEC UpdateFieldCode <DemoData>, <ID>" keeps the code's new demo value.
+CREATE OR REPLACE FUNCTION UpdateFieldCode(DemoData text, ID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE FieldCodes f SET DemoData = $1 WHERE f.FieldCodeID = $2
+$$;
+
+-- ===== Mail matrix =====
+
+-- MailingMatrixSetting.Save / MailingMatrixItem.Save: SaveMailingMatrixSetting @MailingMatrixID, @Mail, @Email, @UserType, @RefID,
+-- @UserID keeps one user's choice for one kind of correspondence (RefID -1: the item's own default).
+CREATE OR REPLACE FUNCTION SaveMailingMatrixSetting(MailingMatrixID integer, Mail boolean, Email boolean, UserType integer, RefID integer,
+  UserID integer) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE MailingMatrixSettings s SET Mail = $2, Email = $3, ModifiedBy = $6, LastModified = now()
+  WHERE s.MailingMatrixID = $1 AND s.UserType = $4 AND s.RefID = $5;
+  IF NOT FOUND THEN
+    INSERT INTO MailingMatrixSettings (MailingMatrixID, Mail, Email, UserType, RefID, ModifiedBy, LastModified) VALUES ($1, $2, $3, $4, $5, $6, now());
+  END IF;
+END $$;
+
+-- frmMMResetTool: [ResetMailMatrixToDefaults] @ClientID, @MailingMatrixID, @Ownership (0 all, 1 owners, 2 non owners), @UserRefID
+-- sets the client's homeowner contacts' choice for that correspondence to the defaults of their kind (ContactMailMatrixDefaults:
+-- 1 primary owner, 2 owner, 3 non owner), or to the item's own default where none is kept.
+CREATE OR REPLACE FUNCTION ResetMailMatrixToDefaults(ClientID integer, MailingMatrixID integer, Ownership integer, UserRefID integer) RETURNS void
+LANGUAGE plpgsql AS $$
+DECLARE r record; v_mask integer;
+BEGIN
+  FOR r IN SELECT l.ContactID, bool_or(l.IsPrimary AND l.IsOwner) AS prim, bool_or(l.IsOwner) AS own
+           FROM LinkContactToUnitAccount l JOIN UnitAccounts a ON a.UnitAccountID = l.UnitAccountID
+           WHERE a.ClientID = $1 AND NOT a.IsDeleted AND NOT l.IsDeleted GROUP BY l.ContactID LOOP
+    CONTINUE WHEN ($3 = 1 AND NOT r.own) OR ($3 = 2 AND r.own);
+    SELECT COALESCE((SELECT d.DefaultBitMask FROM ContactMailMatrixDefaults d WHERE d.CorrespondenceTypeID = $2
+                       AND d.ContactType = CASE WHEN r.prim THEN 1 WHEN r.own THEN 2 ELSE 3 END ORDER BY d.ID LIMIT 1),
+                    (SELECT i.DefaultBitMask FROM MailingMatrixItems i WHERE i.MailingMatrixID = $2), 0) INTO v_mask;
+    PERFORM SaveMailingMatrixSetting($2, (v_mask & 1) <> 0, (v_mask & 2) <> 0, 0, r.ContactID, $4);
+  END LOOP;
+END $$;
+
+-- frmPhoneEmailTool: "EXEC [SetPhoneEmailOptions] <ClientID>, <0 phone | 1 email>, <Action>, <PhoneTypeID>, <Ownership>, <UserRefID>" on the
+-- client's homeowner contacts (Ownership 0 all, 1 owners, 2 non owners). Phones: 0 makes the contact's phone of that type its primary
+-- one, 1 clears primary on phones of that type. E-mails: 2 makes the first address primary, 3 clears primary, 4 / 5 set / clear the
+-- addresses' use in the mail matrix.
+CREATE OR REPLACE FUNCTION SetPhoneEmailOptions(ClientID integer, Kind integer, Action integer, TypeID integer, Ownership integer, UserRefID integer)
+RETURNS void
+LANGUAGE plpgsql AS $$
+DECLARE v_ids integer[];
+BEGIN
+  SELECT array_agg(x.ContactID) INTO v_ids FROM (
+    SELECT l.ContactID, bool_or(l.IsOwner) AS own FROM LinkContactToUnitAccount l JOIN UnitAccounts a ON a.UnitAccountID = l.UnitAccountID
+    WHERE a.ClientID = $1 AND NOT a.IsDeleted AND NOT l.IsDeleted GROUP BY l.ContactID) x
+  WHERE $5 = 0 OR ($5 = 1 AND x.own) OR ($5 = 2 AND NOT x.own);
+  IF v_ids IS NULL THEN RETURN; END IF;
+  IF $2 = 0 THEN
+    IF $3 = 0 THEN
+      UPDATE Phones p SET IsPrimary = (p.PhoneTypeID = $4)
+      WHERE p.RefType = 24 AND p.RefID = ANY (v_ids) AND NOT p.IsDeleted
+        AND EXISTS (SELECT 1 FROM Phones q WHERE q.RefType = 24 AND q.RefID = p.RefID AND q.PhoneTypeID = $4 AND NOT q.IsDeleted);
+    ELSE
+      UPDATE Phones p SET IsPrimary = false WHERE p.RefType = 24 AND p.RefID = ANY (v_ids) AND p.PhoneTypeID = $4 AND NOT p.IsDeleted;
+    END IF;
+  ELSIF $3 = 2 THEN
+    UPDATE Emails e SET IsPrimary = (e.EmailID = (SELECT min(f.EmailID) FROM Emails f WHERE f.RefType = 24 AND f.RefID = e.RefID AND NOT f.IsDeleted))
+    WHERE e.RefType = 24 AND e.RefID = ANY (v_ids) AND NOT e.IsDeleted AND NOT EXISTS (SELECT 1 FROM Emails f WHERE f.RefType = 24 AND f.RefID = e.RefID AND f.IsPrimary AND NOT f.IsDeleted);
+  ELSIF $3 IN (3, 4, 5) THEN
+    UPDATE Emails e SET IsPrimary = CASE WHEN $3 = 3 THEN false ELSE e.IsPrimary END,
+      UseInMailMatrix = CASE $3 WHEN 4 THEN true WHEN 5 THEN false ELSE e.UseInMailMatrix END
+    WHERE e.RefType = 24 AND e.RefID = ANY (v_ids) AND NOT e.IsDeleted;
+  END IF;
+END $$;
+
+-- ===== Web site settings: folders, documents, links =====
+
+-- frmCaliberWebClient / frmCaliberWebMaster: "EXEC CaliberWeb_LoadLinkNodes <ClientID>" -> the link folders (HierarchyType 1) as
+-- the client shows them (its own order, showing and security; IsGlobal for the master folders); with 0, the master folders.
+CREATE OR REPLACE FUNCTION CaliberWeb_LoadLinkNodes(ClientID integer)
+RETURNS TABLE (IsGlobal boolean, CategoryID integer, ClientID integer, HierarchyType integer, ParentID integer, CategoryType integer, CategoryName varchar,
+  DisplayOrder integer, Show boolean, AuthType integer)
+LANGUAGE sql STABLE AS $$
+  SELECT h.ClientID = 0, h.CategoryID, h.ClientID, h.HierarchyType, h.ParentID, h.CategoryType, h.CategoryName::varchar, e.DisplayOrder, e.Show, e.AuthType
+  FROM CaliberWebHierarchy_ClientExceptions e JOIN CaliberWebHierarchy h ON h.CategoryID = e.CategoryID
+  WHERE $1 <> 0 AND e.ClientID = $1 AND h.HierarchyType = 1
+  UNION ALL
+  SELECT true, h.CategoryID, h.ClientID, h.HierarchyType, h.ParentID, h.CategoryType, h.CategoryName::varchar, h.DisplayOrder, h.Show, h.AuthType
+  FROM CaliberWebHierarchy h WHERE $1 = 0 AND h.ClientID = 0 AND h.HierarchyType = 1
+  ORDER BY 8, 2
+$$;
+
+-- frmCaliberWebClient: "EXEC CaliberWeb_LoadWebLinks <ClientID>, <CategoryID>" -> the folder's links (the client's own and the
+-- master ones), in order.
+CREATE OR REPLACE FUNCTION CaliberWeb_LoadWebLinks(ClientID integer, CategoryID integer) RETURNS SETOF WebLinks
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM WebLinks l WHERE l.CategoryID = $2 AND (l.ClientID = $1 OR COALESCE(l.ClientID, 0) = 0) AND NOT COALESCE(l.IsDeleted, false)
+  ORDER BY l.DisplayOrder, l.WebLinkID
+$$;
+
+-- frmCaliberWebClient / Wizard / Master: "EXEC CaliberWeb_LoadDocs <ClientID>, <CategoryID>" -> the documents filed in the folder
+-- for the client (0: the master documents): DocTitle, DocType, DocSize, UploadDate, AddedBy, Web, Resale and the filing.
+CREATE OR REPLACE FUNCTION CaliberWeb_LoadDocs(ClientID integer, CategoryID integer)
+RETURNS TABLE (WebDocID integer, DocID integer, ClientID integer, CategoryID integer, DocTitle varchar, DocType integer, DocSize integer,
+  UploadDate timestamp, AddedBy varchar, Web boolean, Resale boolean, AuthType integer, DisplayOrder integer)
+LANGUAGE sql STABLE AS $$
+  SELECT w.WebDocID, w.DocID, w.ClientID, w.CategoryID, d.DocTitle::varchar, d.DocType, COALESCE(length(d.DocBLOB), 0), d.UploadDate, d.AddedBy::varchar,
+    w.Web, w.Resale, w.AuthType, w.DisplayOrder
+  FROM WebDocs w JOIN Documents d ON d.DocumentID = w.DocID AND NOT d.IsDeleted
+  WHERE COALESCE(w.ClientID, 0) = $1 AND w.CategoryID = $2 AND NOT w.IsDeleted
+  ORDER BY w.DisplayOrder, d.DocTitle
+$$;
+
+-- frmCaliberWebClient / Master (a folder cut and dropped): "EXEC CaliberWebHierarchy_AdjustDisplayOrder <ParentID>, <CategoryID>,
+-- <NewOrder>, <UserID>" files the folder under its new parent at that place and numbers the parent's folders again.
+CREATE OR REPLACE FUNCTION CaliberWebHierarchy_AdjustDisplayOrder(ParentID integer, CategoryID integer, NewOrder integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE CaliberWebHierarchy h SET ParentID = $1, DisplayOrder = $3, LastModified = now(), ModifiedBy = $4 WHERE h.CategoryID = $2;
+  UPDATE CaliberWebHierarchy h SET DisplayOrder = o.n
+  FROM (SELECT x.CategoryID, row_number() OVER (ORDER BY x.DisplayOrder, x.CategoryID <> $2, x.CategoryID) - 1 AS n
+        FROM CaliberWebHierarchy x WHERE x.ParentID = $1) o
+  WHERE h.CategoryID = o.CategoryID;
+$$;
+
+-- frmCaliberWebClient / Wizard: "EXEC ReCalcDisplayOrdersForCaliberWebHierarchyAndFiles <CategoryID>, <ClientID>" numbers the folder's
+-- sub folders (the client's order of them) and its documents for the client again, from 0.
+CREATE OR REPLACE FUNCTION ReCalcDisplayOrdersForCaliberWebHierarchyAndFiles(CategoryID integer, ClientID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE CaliberWebHierarchy_ClientExceptions e SET DisplayOrder = o.n
+  FROM (SELECT x.ID, row_number() OVER (ORDER BY x.DisplayOrder, x.ID) - 1 AS n FROM CaliberWebHierarchy_ClientExceptions x
+        JOIN CaliberWebHierarchy h ON h.CategoryID = x.CategoryID WHERE h.ParentID = $1 AND x.ClientID = $2) o
+  WHERE e.ID = o.ID;
+  UPDATE CaliberWebHierarchy h SET DisplayOrder = o.n
+  FROM (SELECT x.CategoryID, row_number() OVER (ORDER BY x.DisplayOrder, x.CategoryID) - 1 AS n FROM CaliberWebHierarchy x
+        WHERE x.ParentID = $1 AND x.ClientID = $2) o
+  WHERE h.CategoryID = o.CategoryID;
+  UPDATE WebDocs w SET DisplayOrder = o.n
+  FROM (SELECT x.WebDocID, row_number() OVER (ORDER BY x.DisplayOrder, x.WebDocID) - 1 AS n FROM WebDocs x
+        WHERE x.CategoryID = $1 AND COALESCE(x.ClientID, 0) = $2 AND NOT x.IsDeleted) o
+  WHERE w.WebDocID = o.WebDocID;
+$$;
+
+-- frmCaliberWebClient / Wizard / Master: "EXEC DeleteCaliberWebDocumentFolder <CategoryID>, <HierarchyType>, <UserID>" removes the folder
+-- and every folder under it, their client settings, and takes the documents (links) filed in them off the web site.
+CREATE OR REPLACE FUNCTION DeleteCaliberWebDocumentFolder(CategoryID integer, HierarchyType integer, UserID integer) RETURNS void
+LANGUAGE plpgsql AS $$
+DECLARE v_ids integer[];
+BEGIN
+  WITH RECURSIVE t(CategoryID, Depth) AS (SELECT $1, 0 UNION ALL
+    SELECT h.CategoryID, t.Depth + 1 FROM CaliberWebHierarchy h JOIN t ON h.ParentID = t.CategoryID WHERE t.Depth < 50)
+  SELECT array_agg(DISTINCT t.CategoryID) INTO v_ids FROM t;
+  IF $2 = 1 THEN
+    UPDATE WebLinks l SET IsDeleted = true, ModifiedBy = $3, LastModified = now() WHERE l.CategoryID = ANY (v_ids);
+  ELSE
+    UPDATE WebDocs w SET IsDeleted = true WHERE w.CategoryID = ANY (v_ids);
+  END IF;
+  DELETE FROM CaliberWebHierarchy_ClientExceptions e WHERE e.CategoryID = ANY (v_ids);
+  DELETE FROM CaliberWebHierarchy h WHERE h.CategoryID = ANY (v_ids);
+END $$;
+
+-- frmCaliberWebClient / Master (a document dropped into a folder): "EXEC [UpdateWebDocCategoryID] <WebDocID>, <CategoryID>" files it there.
+CREATE OR REPLACE FUNCTION UpdateWebDocCategoryID(WebDocID integer, CategoryID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE WebDocs w SET CategoryID = $2 WHERE w.WebDocID = $1
+$$;
+
+-- frmCaliberWebClient / Master: "EXEC [GetSingleWebDocByID] <WebDocID>" -> the filing: ClientID, DocID, AuthType, Web, Resale.
+CREATE OR REPLACE FUNCTION GetSingleWebDocByID(WebDocID integer) RETURNS SETOF WebDocs
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM WebDocs w WHERE w.WebDocID = $1
+$$;
+
+-- frmCaliberWebClient / Master (a document copied into a folder): "EXEC [CreateWebDocCopy] <ClientID>, <DocID>, <CategoryID>, <AuthType>,
+-- <Web>, <Resale>, <DisplayOrder>, <UserID>" files the document in the folder too.
+CREATE OR REPLACE FUNCTION CreateWebDocCopy(ClientID integer, DocID integer, CategoryID integer, AuthType integer, Web boolean, Resale boolean,
+  DisplayOrder integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO WebDocs (ClientID, DocID, CategoryID, AuthType, Web, Resale, DisplayOrder, CreatedBy) VALUES ($1, $2, $3, $4, $5, $6, $7, $8)
+$$;
+
+-- frmCaliberWebClient.2 / CaliberWebSettingsWizardHelper: "EXEC SyncCaliberWebGlobalNodesWithClient <ClientID>" gives the client its own
+-- settings (order, showing, security) for each master folder it doesn't have yet.
+CREATE OR REPLACE FUNCTION SyncCaliberWebGlobalNodesWithClient(ClientID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO CaliberWebHierarchy_ClientExceptions (CategoryID, ClientID, DisplayOrder, Show, AuthType)
+  SELECT h.CategoryID, $1, h.DisplayOrder, h.Show, h.AuthType FROM CaliberWebHierarchy h
+  WHERE h.ClientID = 0 AND NOT EXISTS (SELECT 1 FROM CaliberWebHierarchy_ClientExceptions e WHERE e.CategoryID = h.CategoryID AND e.ClientID = $1)
+$$;
+
+-- frmCaliberWebMaster: "EXEC SyncCaliberWebGlobalNodesWithAllActiveClients" does the same for every active client on the web site.
+CREATE OR REPLACE FUNCTION SyncCaliberWebGlobalNodesWithAllActiveClients() RETURNS void
+LANGUAGE sql AS $$
+  SELECT SyncCaliberWebGlobalNodesWithClient(c.ClientID) FROM Clients c WHERE NOT c.IsDeleted AND NOT COALESCE(c.Inactive, false) AND COALESCE(c.UseCaliberWeb, false);
+$$;
+
+-- frmCaliberWebClientWizard / Master: "EXEC SetClientCaliberWebProvider <ProviderID>, <ClientID>": 0 removes the client's provider,
+-- another id sets it.
+CREATE OR REPLACE FUNCTION SetClientCaliberWebProvider(ProviderID integer, ClientID integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM ClientCaliberWebProviders p WHERE p.ClientID = $2 AND ($1 = 0 OR p.ProviderID = $1);
+  INSERT INTO ClientCaliberWebProviders (ClientID, ProviderID) SELECT $2, $1 WHERE $1 <> 0;
+$$;
+
+-- CaliberWebSettingsWizardHelper: [LoadCaliberPortalSettingsPaymentProviders] @ListOfIDs (ids joined by commas) -> ProviderID, ProviderName.
+CREATE OR REPLACE FUNCTION LoadCaliberPortalSettingsPaymentProviders(ListOfIDs varchar) RETURNS SETOF CaliberWebPaymentProviders
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM CaliberWebPaymentProviders p
+  WHERE p.ProviderID::text = ANY (SELECT trim(x) FROM unnest(string_to_array(COALESCE($1, ''), ',')) x) ORDER BY p.ProviderName
+$$;
+
+-- frmCaliberWebInvoiceSettings (type 0) / frmCaliberWebMaster (type 1): LoadCustomNote @Type -> the note (a scalar).
+CREATE OR REPLACE FUNCTION LoadCustomNote(Type integer) RETURNS TABLE (CustomNote text)
+LANGUAGE sql STABLE AS $$
+  SELECT n.CustomNote FROM CustomNotes n WHERE n.Type = $1
+$$;
+
+-- SaveCustomNote @Type, @CustomNote keeps the note.
+CREATE OR REPLACE FUNCTION SaveCustomNote(Type integer, CustomNote text) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO CustomNotes (Type, CustomNote) VALUES ($1, $2) ON CONFLICT (Type) DO UPDATE SET CustomNote = EXCLUDED.CustomNote
+$$;
+
+-- The program's contact and client contact groups: "EXEC LoadClientContactGroups <ClientID>, <DivisionID>" -> the client's groups and
+-- the company's own (ClientID 0), GroupID, GroupName ...
+CREATE OR REPLACE FUNCTION LoadClientContactGroups(ClientID integer, DivisionID integer) RETURNS SETOF ContactGroups
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ContactGroups g WHERE NOT g.IsDeleted AND (g.ClientID = $1 OR COALESCE(g.ClientID, 0) = 0) ORDER BY g.GroupName
+$$;
+
+-- ===== Web site logins of homeowner contacts =====
+
+-- The user name a contact's person (1 or 2) gets: first initial and last name, lower case, made unique among the logins with a number.
+CREATE OR REPLACE FUNCTION shell_contact_username(ContactID integer, Person integer) RETURNS varchar
+LANGUAGE plpgsql STABLE AS $$
+DECLARE base varchar; n integer := 1; v varchar;
+BEGIN
+  SELECT lower(regexp_replace(left(COALESCE(CASE WHEN $2 = 2 THEN c.FirstName2 ELSE COALESCE(c.FirstName1, c.FirstName) END, ''), 1)
+           || COALESCE(CASE WHEN $2 = 2 THEN c.LastName2 ELSE COALESCE(c.LastName1, c.LastName) END, ''), '[^A-Za-z0-9]', '', 'g'))
+  INTO base FROM Contacts c WHERE c.ContactID = $1;
+  IF COALESCE(base, '') = '' THEN base := 'contact' || $1; END IF;
+  v := base;
+  WHILE EXISTS (SELECT 1 FROM Logins l WHERE lower(l.Username) = v AND NOT l.IsDeleted AND NOT (l.UserType = 24 AND l.RefID = $1)) LOOP
+    v := base || n; n := n + 1;
+  END LOOP;
+  RETURN v;
+END $$;
+
+-- Functions.GenerateUIDPasswordForContact: "EXEC GenerateUIDPWDForContact <ContactID>, <Person1or2>" -> Username, Password (plain; the program
+-- encrypts it) for the contact's first or second person.
+CREATE OR REPLACE FUNCTION GenerateUIDPWDForContact(ContactID integer, Person1or2 integer) RETURNS TABLE (Username varchar, Password varchar)
+LANGUAGE sql VOLATILE AS $$
+  SELECT shell_contact_username(c.ContactID, $2), substr(md5(random()::text || clock_timestamp()::text), 1, 8)::varchar
+  FROM Contacts c WHERE c.ContactID = $1
+$$;
+
+-- frmCaliberWebClient / frmCaliberWebSettings: "EXEC GetContactsWithoutUIDPWDs <ClientID>" -> the client's homeowner contacts that have no web
+-- site login yet, each with a user name and a password (plain) to give it: ContactID, Username, Password, LoginID.
+CREATE OR REPLACE FUNCTION GetContactsWithoutUIDPWDs(ClientID integer) RETURNS TABLE (ContactID integer, Username varchar, Password varchar, LoginID integer)
+LANGUAGE sql VOLATILE AS $$
+  SELECT c.ContactID, shell_contact_username(c.ContactID, 1), substr(md5(random()::text || c.ContactID || clock_timestamp()::text), 1, 8)::varchar, 0
+  FROM Contacts c
+  WHERE NOT c.IsDeleted AND COALESCE(c.LoginID1, 0) = 0
+    AND EXISTS (SELECT 1 FROM LinkContactToUnitAccount l JOIN UnitAccounts a ON a.UnitAccountID = l.UnitAccountID
+                WHERE l.ContactID = c.ContactID AND a.ClientID = $1 AND NOT l.IsDeleted AND NOT a.IsDeleted)
+  ORDER BY c.ContactID
+$$;
+
+-- frmCaliberWebClient / frmCaliberWebSettings / ucDXContact: SetContactLogin @ContactID, @Username, @Password (encrypted) gives the contact's
+-- first person its web site login (or changes it) -> LoginID.
+CREATE OR REPLACE FUNCTION SetContactLogin(ContactID integer, Username varchar, Password varchar) RETURNS TABLE (LoginID integer)
+LANGUAGE plpgsql AS $$
+DECLARE id integer;
+BEGIN
+  SELECT l.LoginID INTO id FROM Contacts c JOIN Logins l ON l.LoginID = c.LoginID1 AND NOT l.IsDeleted WHERE c.ContactID = $1;
+  IF id IS NULL THEN
+    INSERT INTO Logins (Username, Password, UserType, RefID) VALUES ($2, $3, 24, $1) RETURNING Logins.LoginID INTO id;
+  ELSE
+    UPDATE Logins l SET Username = $2, Password = $3 WHERE l.LoginID = id;
+  END IF;
+  UPDATE Contacts c SET LoginID1 = id, LastModified = LOCALTIMESTAMP WHERE c.ContactID = $1;
+  RETURN QUERY SELECT id;
+END $$;
+
+-- frmCaliberWebClient / frmCaliberWebSettings (overwrite passwords): "EXEC DIAG_GetAllLoginsForClientID <ClientID>" -> the web site logins
+-- of the client's homeowner contacts, each with a new password (plain): LoginID, Username, Password.
+CREATE OR REPLACE FUNCTION DIAG_GetAllLoginsForClientID(ClientID integer) RETURNS TABLE (LoginID integer, Username varchar, Password varchar, OldPassword varchar)
+LANGUAGE sql VOLATILE AS $$
+  SELECT DISTINCT ON (g.LoginID) g.LoginID, g.Username, substr(md5(random()::text || g.LoginID || clock_timestamp()::text), 1, 8)::varchar, g.Password
+  FROM Logins g JOIN Contacts c ON c.ContactID = g.RefID AND g.UserType = 24 AND g.LoginID IN (c.LoginID1, c.LoginID2)
+  JOIN LinkContactToUnitAccount l ON l.ContactID = c.ContactID AND NOT l.IsDeleted
+  JOIN UnitAccounts a ON a.UnitAccountID = l.UnitAccountID AND a.ClientID = $1 AND NOT a.IsDeleted
+  WHERE NOT g.IsDeleted ORDER BY g.LoginID
+$$;
+
+-- "EXEC DIAG_GetLoginsWithBlankPasswords <ClientID>" -> the same for the logins that have a user name but no password.
+CREATE OR REPLACE FUNCTION DIAG_GetLoginsWithBlankPasswords(ClientID integer) RETURNS TABLE (LoginID integer, Username varchar, Password varchar, OldPassword varchar)
+LANGUAGE sql VOLATILE AS $$
+  SELECT * FROM DIAG_GetAllLoginsForClientID($1) x WHERE COALESCE(x.Username, '') <> '' AND COALESCE(x.OldPassword, '') = ''
+$$;
+
+-- ===== Directory =====
+
+-- frmCaliberWebClient / Master: "EXEC LoadDirectoryListingOptions <ClientID>, <ListingObjectType 24|25>, <ClientContactGroupID>" -> the
+-- client's directory options for contacts (24) or a client contact group (25); the master ones (ClientID 0) where it has none.
+CREATE OR REPLACE FUNCTION LoadDirectoryListingOptions(ClientID integer, ListingObjectType integer, ClientContactGroupID integer)
+RETURNS SETOF DirectoryListingOptions
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM DirectoryListingOptions o
+  WHERE NOT COALESCE(o.IsDeleted, false) AND o.ListingObjectType = $2 AND COALESCE(o.ClientContactGroupID, 0) = $3
+    AND o.ClientID = COALESCE((SELECT x.ClientID FROM DirectoryListingOptions x WHERE x.ClientID = $1 AND x.ListingObjectType = $2
+                                 AND COALESCE(x.ClientContactGroupID, 0) = $3 AND NOT COALESCE(x.IsDeleted, false) LIMIT 1), 0)
+  ORDER BY o.OptionID
+$$;
+
+-- frmCaliberWebClient (reset to master): "EXEC DeleteDirectoryListingsForClient <ClientID>, <UserID>" drops the client's own options.
+CREATE OR REPLACE FUNCTION DeleteDirectoryListingsForClient(ClientID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE DirectoryListingOptions o SET IsDeleted = true WHERE o.ClientID = $1 AND $1 <> 0
+$$;
+
+-- frmCaliberWebClient: "EXEC API2_GetDirectoryListing <ClientID>, <24 contacts | 25 client contacts>, <GroupID>, <Options>" -> the directory
+-- as the options show it: the client's homeowner contacts (24) or the members of a client contact group (25) with name, address,
+-- e-mail and phone.
+CREATE OR REPLACE FUNCTION API2_GetDirectoryListing(ClientID integer, ListingObjectType integer, GroupID integer, Options integer)
+RETURNS TABLE ("Name" text, "Address" text, "Email" text, "Phone" text)
+LANGUAGE sql STABLE AS $$
+  SELECT DISTINCT COALESCE(c.DisplayName, trim(COALESCE(c.FirstName, '') || ' ' || COALESCE(c.LastName, '')))::text,
+    trim(COALESCE(u.Address1, '') || ' ' || COALESCE(u.City, '') || ' ' || COALESCE(u.State, '') || ' ' || COALESCE(u.ZipCode, ''))::text,
+    c.Email1::text,
+    (SELECT COALESCE(p.AreaCode || '-', '') || p.Number FROM Phones p WHERE p.RefType = 24 AND p.RefID = c.ContactID AND NOT p.IsDeleted
+     ORDER BY p.IsPrimary DESC, p.PhoneID LIMIT 1)::text
+  FROM Contacts c JOIN LinkContactToUnitAccount l ON l.ContactID = c.ContactID AND NOT l.IsDeleted
+  JOIN UnitAccounts a ON a.UnitAccountID = l.UnitAccountID AND a.IsCurrent AND NOT a.IsDeleted JOIN Units u ON u.UnitID = a.UnitID
+  WHERE $2 = 24 AND a.ClientID = $1 AND NOT c.IsDeleted
+    AND NOT EXISTS (SELECT 1 FROM DirectoryOptOuts o WHERE o.RefType = 24 AND o.RefID = c.ContactID AND o.OptOutEntirely AND NOT o.IsDeleted)
+  UNION ALL
+  SELECT cc.Name::text, trim(COALESCE(cc.Address1, '') || ' ' || COALESCE(cc.City, '') || ' ' || COALESCE(cc.State, '') || ' ' || COALESCE(cc.ZipCode, ''))::text,
+    NULL::text, NULL::text
+  FROM ClientContacts cc
+  WHERE $2 = 25 AND cc.ClientID = $1 AND NOT cc.IsDeleted
+  ORDER BY 1
+$$;
+
+-- frmCaliberWebClient (directory settings): [LoadDirectoryClientSettings] @ClientID -> the client's settings rows (DirectorySetting(row)).
+CREATE OR REPLACE FUNCTION LoadDirectoryClientSettings(ClientID integer) RETURNS SETOF DirectorySettings
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM DirectorySettings s WHERE s.ClientID = $1 AND NOT s.IsDeleted ORDER BY s.Type, s.SettingsID
+$$;
+
+-- UtilityClasses.Directory.DirectorySetting.Save: [SaveDirectorySettings] @SettingsID .. @UserID, @NewID (in/out) -> the row's id.
+CREATE OR REPLACE FUNCTION SaveDirectorySettings(SettingsID integer, SettingsLevel integer, SettingsType integer, RefID integer, ClientID integer,
+  NameEnabled boolean, MailingAddressEnabled boolean, UnitAddressEnabled boolean, EmailEnabled boolean, PhoneNumberEnabled boolean,
+  PhotoEnabled boolean, IsDeleted boolean, UserID integer, INOUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE($1, 0) > 0 THEN
+    UPDATE DirectorySettings s SET SettingsLevel = $2, Type = $3, RefID = $4, ClientID = $5, NameEnabled = $6, MailingAddressEnabled = $7,
+      UnitAddressEnabled = $8, EmailEnabled = $9, PhoneNumberEnabled = $10, PhotoEnabled = $11, IsDeleted = $12, ModifiedBy = $13, LastModified = now()
+    WHERE s.SettingsID = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO DirectorySettings (SettingsLevel, Type, RefID, ClientID, NameEnabled, MailingAddressEnabled, UnitAddressEnabled, EmailEnabled,
+      PhoneNumberEnabled, PhotoEnabled, IsDeleted, ModifiedBy, LastModified)
+    VALUES ($2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, now()) RETURNING DirectorySettings.SettingsID INTO NewID;
+  END IF;
+END $$;
+
+-- ===== Homeowner contacts (CommonClasses.Contact) =====
+
+-- Contact.LoadFamilyMembers: "EXEC LoadFamilyMembers <ContactID>" -> FamilyMemberID, ContactID, Name, DOB, DOBSet, Notes.
+CREATE OR REPLACE FUNCTION LoadFamilyMembers(ContactID integer) RETURNS SETOF FamilyMembers
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM FamilyMembers f WHERE f.ContactID = $1 AND NOT f.IsDeleted ORDER BY f.Name, f.FamilyMemberID
+$$;
+
+-- Contact.LoadPets: "EXEC LoadPets <ContactID>" -> PetID, ContactID, Name, Type, Breed, Size, LicenseNumber, Notes.
+CREATE OR REPLACE FUNCTION LoadPets(ContactID integer) RETURNS SETOF Pets
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Pets p WHERE p.ContactID = $1 AND NOT COALESCE(p.IsDeleted, false) ORDER BY p.Name, p.PetID
+$$;
+
+-- Contact.LoadDirectoryOptOuts: "EXEC LoadDirectoryOptOuts <RefType>, <RefID>, <ContactGroupID>" -> OptOutID, RefType, RefID, ContactGroupID,
+-- ColumnName, OptOutEntirely, OptOutType.
+CREATE OR REPLACE FUNCTION LoadDirectoryOptOuts(RefType integer, RefID integer, ContactGroupID integer)
+RETURNS TABLE (OptOutID integer, RefType integer, RefID integer, ContactGroupID integer, ColumnName varchar, OptOutEntirely boolean, OptOutType integer)
+LANGUAGE sql STABLE AS $$
+  SELECT o.ID, o.RefType, o.RefID, o.ContactGroupID, o.ColumnName, o.OptOutEntirely, o.OptOutType FROM DirectoryOptOuts o
+  WHERE o.RefType = $1 AND o.RefID = $2 AND COALESCE(o.ContactGroupID, 0) = $3 AND NOT COALESCE(o.IsDeleted, false) ORDER BY o.ID
+$$;
+
+-- Contact.Save: ClearDirectoryOptOut @RefType, @RefID, @ContactGroupID clears the contact's opt-outs before they are written again.
+CREATE OR REPLACE FUNCTION ClearDirectoryOptOut(RefType integer, RefID integer, ContactGroupID integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM DirectoryOptOuts o WHERE o.RefType = $1 AND o.RefID = $2 AND COALESCE(o.ContactGroupID, 0) = $3
+$$;
+
+-- Contact.LoadAlternateAddresses: LoadContactAlternateAddresses @ContactID -> the contact's other mailing addresses.
+CREATE OR REPLACE FUNCTION LoadContactAlternateAddresses(ContactID integer) RETURNS SETOF ContactAlternateAddresses
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ContactAlternateAddresses a WHERE a.ContactID = $1 AND NOT COALESCE(a.IsDeleted, false) ORDER BY a.IsDefault DESC, a.AddressID
+$$;
+
+-- Contact.Save: SaveContact @ContactID .. @PreferredLanguageId, @NewID out (last) adds or changes a homeowner contact (the first person's
+-- name also as FirstName / LastName, which the lists read).
+CREATE OR REPLACE FUNCTION SaveContact(ContactID integer, Title1 varchar, FirstName1 varchar, MiddleInitial1 varchar, LastName1 varchar, Suffix1 varchar,
+  Title2 varchar, FirstName2 varchar, MiddleInitial2 varchar, LastName2 varchar, Suffix2 varchar, Entity varchar, DisplayName varchar,
+  SameAsUnit boolean, UnitNumber varchar, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar, Country varchar,
+  AllowLogIn boolean, Username1 varchar, Password1 varchar, Username2 varchar, Password2 varchar, OK2Email boolean, SendLetter boolean,
+  dtStart timestamp, dtEnd timestamp, DOB1 timestamp, DOB2 timestamp, DOB1Set boolean, DOB2Set boolean, AllowLogin2 boolean, LoginID1 integer,
+  LoginID2 integer, Renter boolean, RentalStartDate timestamp, RentalEndDate timestamp, CompanyName varchar, ExternalKey varchar, OptOut boolean,
+  InCareOf varchar, UserID integer, PreferredLanguageId integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE($1, 0) > 0 THEN
+    UPDATE Contacts c SET Title1 = $2, FirstName1 = $3, MiddleInitial1 = $4, LastName1 = $5, Suffix1 = $6, Title2 = $7, FirstName2 = $8,
+      MiddleInitial2 = $9, LastName2 = $10, Suffix2 = $11, Entity = $12, DisplayName = $13, SameAsUnit = $14, UnitNumber = $15, Address1 = $16,
+      Address2 = $17, City = $18, State = $19, ZipCode = $20, Country = $21, AllowLogIn = $22, Username1 = $23, Password1 = $24, Username2 = $25,
+      Password2 = $26, OK2Email = $27, SendLetter = $28, dtStart = $29, dtEnd = $30, DOB1 = $31, DOB2 = $32, DOB1Set = $33, DOB2Set = $34,
+      AllowLogin2 = $35, LoginID1 = $36, LoginID2 = $37, Renter = $38, RentalStartDate = $39, RentalEndDate = $40, CompanyName = $41,
+      ExternalKey = $42, OptOut = $43, InCareOf = $44, ModifiedBy = $45, LastModified = LOCALTIMESTAMP, PreferredLanguageId = $46,
+      FirstName = $3, LastName = $5
+    WHERE c.ContactID = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO Contacts (Title1, FirstName1, MiddleInitial1, LastName1, Suffix1, Title2, FirstName2, MiddleInitial2, LastName2, Suffix2, Entity,
+      DisplayName, SameAsUnit, UnitNumber, Address1, Address2, City, State, ZipCode, Country, AllowLogIn, Username1, Password1, Username2, Password2,
+      OK2Email, SendLetter, dtStart, dtEnd, DOB1, DOB2, DOB1Set, DOB2Set, AllowLogin2, LoginID1, LoginID2, Renter, RentalStartDate, RentalEndDate,
+      CompanyName, ExternalKey, OptOut, InCareOf, CreatedBy, LastModified, PreferredLanguageId, FirstName, LastName)
+    VALUES ($2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, $14, $15, $16, $17, $18, $19, $20, $21, $22, $23, $24, $25, $26, $27, $28, $29, $30,
+      $31, $32, $33, $34, $35, $36, $37, $38, $39, $40, $41, $42, $43, $44, $45, LOCALTIMESTAMP, $46, $3, $5)
+    RETURNING Contacts.ContactID INTO NewID;
+  END IF;
+END $$;
+
+-- ===== Maintenance company, vendors =====
+
+-- frmMaintenanceCompanyCategories / frmMCMaterials / frmMCTime: "EXEC LoadMaintenanceCompanyCategories" -> CategoryID, Category, LineItemCode.
+CREATE OR REPLACE FUNCTION LoadMaintenanceCompanyCategories() RETURNS SETOF MaintenanceCategories
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM MaintenanceCategories c WHERE NOT COALESCE(c.IsDeleted, false) ORDER BY c.Category
+$$;
+
+-- frmMaintenanceLocations / frmProblem / frmMCMaterials: "EXEC LoadMaintenanceCompanyLocations" -> MLocID, Location, SalesTax.
+CREATE OR REPLACE FUNCTION LoadMaintenanceCompanyLocations() RETURNS SETOF MaintenanceLocations
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM MaintenanceLocations l WHERE NOT COALESCE(l.IsDeleted, false) ORDER BY l.Location
+$$;
+
+-- frmMaintenanceCompany / frmMCMaterials: "EXEC LoadMaterials" -> the materials (Material(row)).
+CREATE OR REPLACE FUNCTION LoadMaterials() RETURNS SETOF Materials
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Materials m WHERE NOT COALESCE(m.IsDeleted, false) ORDER BY m.PartNumber, m.MaterialID
+$$;
+
+-- Vendor.LoadVendorContacts / frmMaintenanceCompany: "EXEC LoadVendorContacts <VendorID>" -> the vendor's contacts (VendorContact(row)),
+-- the primary one first.
+CREATE OR REPLACE FUNCTION LoadVendorContacts(VendorID integer) RETURNS SETOF VendorContacts
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM VendorContacts c WHERE c.VendorID = $1 AND NOT COALESCE(c.IsDeleted, false) ORDER BY c.IsPrimary DESC, c.Name, c.VContactID
+$$;
+
+-- frmMaintenanceCompany: "EXEC LoadVendorContactsForMaintenanceCompany <VendorID>" -> the vendor's contacts that work for the maintenance
+-- company (MaintenanceCompany set), with their hourly rates.
+CREATE OR REPLACE FUNCTION LoadVendorContactsForMaintenanceCompany(VendorID integer) RETURNS SETOF VendorContacts
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM VendorContacts c WHERE c.VendorID = $1 AND COALESCE(c.MaintenanceCompany, false) AND NOT COALESCE(c.IsDeleted, false)
+  ORDER BY c.Name, c.VContactID
+$$;
+
+-- frmMaintenanceCompany: "EXEC LoadVendorsForMaintenanceCompany" -> the vendors in the maintenance company: VendorID, CompanyName, Location.
+CREATE OR REPLACE FUNCTION LoadVendorsForMaintenanceCompany() RETURNS SETOF Vendors
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Vendors v WHERE COALESCE(v.MaintenanceCompany, false) AND NOT v.IsDeleted ORDER BY v.CompanyName, v.Location
+$$;
+
+-- frmVendors (the dashboards' vendor list) / frmMaintenanceCompany / frmVendorCredits: "EXEC LoadVendorsShort <Level>, <RefID>" -> the
+-- vendors of the company (-1), of a division (0) or of an association (1) they are assigned to: VendorID, CompanyName, DBA, Location,
+-- PrimaryContactName, Phone.
+CREATE OR REPLACE FUNCTION LoadVendorsShort(Level integer, RefID integer)
+RETURNS TABLE (VendorID integer, CompanyName varchar, DBA varchar, Location varchar, PrimaryContactName varchar, Phone varchar, Email varchar,
+  VendorCode varchar, IsActive boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT v.VendorID, v.CompanyName::varchar, v.DBA::varchar, v.Location::varchar, v.PrimaryContactName::varchar, v.Phone::varchar, v.Email::varchar,
+    v.VendorCode::varchar, v.IsActive
+  FROM Vendors v
+  WHERE NOT v.IsDeleted
+    AND ($1 NOT IN (0, 1) OR EXISTS (SELECT 1 FROM VendorAssignments a WHERE a.VendorID = v.VendorID AND a.RefType = $1 AND a.RefID = $2
+                                      AND NOT COALESCE(a.DoNotAllow, false)))
+  ORDER BY COALESCE(NULLIF(v.DBA, ''), v.CompanyName), v.Location
+$$;
+
+-- ===== Alerts on the main window (ucAdmin) =====
+
+-- ucAdmin (an accounting request alert): "EXEC GetAccountingRequestDetail <RequestID>" -> the request with its home, owner, association
+-- and the linked charge (AccountingRequest(row)).
+CREATE OR REPLACE FUNCTION GetAccountingRequestDetail(RequestID integer)
+RETURNS TABLE (AccountingRequestID integer, RequestText text, RequestType integer, RequestDate timestamp, ClientID integer, GroupID integer, UnitID integer,
+  UnitAccountID integer, ARTransactionID integer, TAcctID integer, Status integer, DivisionID integer, IsDeleted boolean, CreatedBy integer,
+  UnitAddress varchar, PrimaryOwner varchar, PrimaryOwnerID integer, ClientName varchar, UnitAccountNumber varchar, PostingDate timestamp,
+  PostingCode varchar, Description text, RefNumber varchar, Amount numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT r.AccountingRequestID, r.RequestText::text, r.RequestType, r.RequestDate, r.ClientID, u.GroupID, r.UnitID, r.UnitAccountID, r.ARTransactionID,
+    r.TAcctID, r.Status, c.DivisionID, r.IsDeleted, r.CreatedBy, u.Address1::varchar, o.DisplayName::varchar, o.ContactID, c.ClientName::varchar,
+    a.AccountNumber::varchar, t.PostingDate, pc.PostingCode::varchar, t.Description::text, t.RefNumber::varchar, t.Amount::numeric
+  FROM AccountingRequests r
+  LEFT JOIN Clients c ON c.ClientID = r.ClientID
+  LEFT JOIN Units u ON u.UnitID = r.UnitID
+  LEFT JOIN UnitAccounts a ON a.UnitAccountID = r.UnitAccountID
+  LEFT JOIN LATERAL (SELECT ct.ContactID, COALESCE(ct.DisplayName, trim(COALESCE(ct.FirstName, '') || ' ' || COALESCE(ct.LastName, ''))) AS DisplayName
+                     FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID
+                     WHERE l.UnitAccountID = r.UnitAccountID AND NOT l.IsDeleted ORDER BY l.IsPrimary DESC, ct.ContactID LIMIT 1) o ON true
+  LEFT JOIN ARTransactions t ON t.ARTransactionID = r.ARTransactionID AND r.ARTransactionID > 0
+  LEFT JOIN PostingCodes pc ON pc.PostingCodeID = t.PostingCodeID
+  WHERE r.AccountingRequestID = $1
+$$;
+
+-- ucAdmin (an invoice alert): [GetClientIDForInvoice] @InvoiceID, @UserID -> the invoice's association, 0 where there is none.
+CREATE OR REPLACE FUNCTION GetClientIDForInvoice(InvoiceID integer, UserID integer) RETURNS TABLE (ClientID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT COALESCE((SELECT i.ClientID FROM Invoices i JOIN Clients c ON c.ClientID = i.ClientID AND NOT c.IsDeleted
+                   WHERE i.InvoiceID = $1 AND NOT i.IsDeleted), 0)
+$$;
+
+-- ucAdmin (a violation alert), frmUnitList, frmDXPlatMap, frmChangeOwnerWizard: "EXEC LoadViolation <ViolationID>" -> the violation's row
+-- (Violation(row) reads the columns it finds).
+CREATE OR REPLACE FUNCTION LoadViolation(ViolationID integer) RETURNS SETOF Violations
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Violations v WHERE v.ViolationID = $1 AND NOT v.IsDeleted
+$$;
+
+-- ===== Lockbox imports (frmMain, ucAdmin's auto lockbox alerts) =====
+
+-- frmMain (AR > Lockbox menu) / AutomatedBankingIntegration: "EXEC LoadLockboxImports <ImportTypeEnum>" -> the import definitions of that
+-- type with the bank each is linked to: ImportDefinitionID, DefinitionName, BankID ...
+CREATE OR REPLACE FUNCTION LoadLockboxImports(ImportTypeEnum integer)
+RETURNS TABLE (ImportDefinitionID integer, DefinitionName varchar, ImportTypeEnum integer, LockboxTAccountID integer, LockboxPostingCodeID integer,
+  BankID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT d.ImportDefinitionID, d.DefinitionName::varchar, d.ImportTypeEnum, d.LockboxTAccountID, d.LockboxPostingCodeID,
+    (SELECT l.BankID FROM ImportLinkToBank l WHERE l.ImportDefID = d.ImportDefinitionID ORDER BY l.LinkID LIMIT 1)
+  FROM ImportDefinitions d WHERE NOT d.IsDeleted AND d.ImportTypeEnum = $1 ORDER BY d.ImportDefinitionID
+$$;
+
+-- frmMain: "EXEC CheckForUsedLockboxFile <FileName>" -> how many times that file was imported before.
+CREATE OR REPLACE FUNCTION CheckForUsedLockboxFile(FileName varchar) RETURNS TABLE (UsedCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT count(*)::integer FROM UsedLockboxFiles f WHERE lower(f.FileName) = lower($1)
+$$;
+
+-- frmMain / ucAdmin / AutomatedBankingIntegration: "EXEC WriteUsedLockboxFile <FileName>, <UserID>" records the import of the file -> its id.
+CREATE OR REPLACE FUNCTION WriteUsedLockboxFile(FileName varchar, UserID integer) RETURNS TABLE (LockboxFileID integer)
+LANGUAGE sql AS $$
+  INSERT INTO UsedLockboxFiles (FileName, CreatedBy) VALUES ($1, $2) RETURNING UsedLockboxFiles.LockboxFileID
+$$;
+
+-- frmMain: "EXEC ThisBankIsUsingTheAutoLockboxScheduledTaskFeature <BankID>" -> whether the bank's lockbox comes in by the automated
+-- banking integration.
+CREATE OR REPLACE FUNCTION ThisBankIsUsingTheAutoLockboxScheduledTaskFeature(BankID integer) RETURNS TABLE (InUse boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT COALESCE((SELECT COALESCE(b.UseAdvancedIntegration, 0) > 0 FROM Banks b WHERE b.BankID = $1), false)
+$$;
+
+-- frmMain (rows left out of a manual lockbox import): SaveLockboxDidNotProcess @AccountNumber .. @Reason, @UserID keeps the row and why.
+CREATE OR REPLACE FUNCTION SaveLockboxDidNotProcess(AccountNumber varchar, CreditAmount numeric, PostingDate timestamp, Description text,
+  RefNumber varchar, GroupID integer, ClientID integer, Client varchar, PostingCodeID varchar, TAcctID integer, UnitAccountNumber varchar,
+  DisplayName varchar, ExtraData text, UniqueID integer, Reason text, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO LockboxDidNotProcess (AccountNumber, CreditAmount, PostingDate, Description, RefNumber, GroupID, ClientID, Client, PostingCodeID, TAcctID,
+    UnitAccountNumber, DisplayName, ExtraData, UniqueID, Reason, CreatedBy)
+  VALUES ($1, $2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, $14, $15, $16)
+$$;
+
+-- frmMain / ucAdmin / AutomatedBankingIntegration: [SaveLockboxReport] @PostingDate, @BankID, @TransCount, @LockboxFileID, @UserID,
+-- @NewID out: the report of a posted lockbox file.
+CREATE OR REPLACE FUNCTION SaveLockboxReport(PostingDate timestamp, BankID integer, TransCount integer, LockboxFileID integer, UserID integer,
+  OUT NewID integer)
+LANGUAGE sql AS $$
+  INSERT INTO LockboxReports (PostingDate, BankID, TransCount, LockboxFileID, CreatedBy, DateCreated) VALUES ($1, $2, $3, $4, $5, LOCALTIMESTAMP)
+  RETURNING LockboxReports.ReportID
+$$;
+
+-- ucAdmin (auto lockbox alert, "do not process"): "EXEC AutoLockboxDoNotProcessRecord <RecordID>, <BankBatchID>, <UserID>".
+CREATE OR REPLACE FUNCTION AutoLockboxDoNotProcessRecord(RecordID integer, BankBatchID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE LockboxRecords r SET DoNotProcess = true, BankBatchID = COALESCE(NULLIF($2, 0), r.BankBatchID) WHERE r.RecordID = $1
+$$;
+
+-- ucAdmin (auto lockbox alert, posted again): "EXEC AutoLockboxRecordProcessed <RecordID>, <BankBatchID>, <UserID>".
+CREATE OR REPLACE FUNCTION AutoLockboxRecordProcessed(RecordID integer, BankBatchID integer, UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE LockboxRecords r SET Posted = true, Matched = true, ErrorMessage = NULL, BankBatchID = COALESCE(NULLIF($2, 0), r.BankBatchID) WHERE r.RecordID = $1
+$$;
+
+-- ucAdmin / AutomatedBankingIntegration: "EXEC FixLockboxRecordARTransactionMisMatches" links each lockbox record to the payment posted
+-- from it (ARTransactions.LockboxRecordID) where the record names another or none.
+CREATE OR REPLACE FUNCTION FixLockboxRecordARTransactionMisMatches() RETURNS void
+LANGUAGE sql AS $$
+  UPDATE LockboxRecords r SET ARTransactionID = t.ARTransactionID, Posted = true
+  FROM ARTransactions t WHERE t.LockboxRecordID = r.RecordID AND NOT t.IsDeleted AND COALESCE(r.ARTransactionID, 0) <> t.ARTransactionID
+$$;
+
+-- ucAdmin / AutomatedBankingIntegration: "EXEC AUTO_LockboxAlreadyPosted <BankDataType>, <LockboxID>, <BankAccountNumber>" -> whether a
+-- lockbox record of that bank item was posted already.
+CREATE OR REPLACE FUNCTION AUTO_LockboxAlreadyPosted(BankDataType integer, LockboxID bigint, BankAccountNumber bigint) RETURNS TABLE (AlreadyPosted boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT EXISTS (SELECT 1 FROM LockboxRecords r WHERE r.BankDataType = $1 AND r.BankPrimaryKey = $2 AND r.BankAccountNumber = $3
+                 AND COALESCE(r.Posted, false) AND NOT COALESCE(r.IsDeleted, false))
+$$;
+
+-- ucAdmin / AutomatedBankingIntegration: "EXEC GetLockboxExtraData <AccountNumber>, <UsePriorAccountNumbers 1|0>, <AssociationID>" -> the
+-- homeowner account a lockbox payment is for, with its owner, association and the association's lockbox posting code: UnitAccountID,
+-- DisplayName, Description, PostingCodeID, GroupID, ClientID, ClientName, TAcctID, BankAccountNumber.
+CREATE OR REPLACE FUNCTION GetLockboxExtraData(AccountNumber varchar, UsePriorAccountNumbers integer, AssociationID varchar)
+RETURNS TABLE (UnitAccountID integer, DisplayName varchar, Description varchar, PostingCodeID integer, GroupID integer, ClientID integer,
+  ClientName varchar, TAcctID integer, BankAccountNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.UnitAccountID,
+    (SELECT COALESCE(ct.DisplayName, trim(COALESCE(ct.FirstName, '') || ' ' || COALESCE(ct.LastName, ''))) FROM LinkContactToUnitAccount l
+     JOIN Contacts ct ON ct.ContactID = l.ContactID WHERE l.UnitAccountID = a.UnitAccountID AND NOT l.IsDeleted ORDER BY l.IsPrimary DESC, ct.ContactID LIMIT 1)::varchar,
+    'Lockbox Payment'::varchar, pc.PostingCodeID, a.GroupID, c.ClientID, c.ClientName::varchar, pc.TAcctID, NULL::varchar
+  FROM UnitAccounts a JOIN Clients c ON c.ClientID = a.ClientID
+  LEFT JOIN LATERAL (SELECT p.PostingCodeID, p.TAcctID FROM PostingCodes p WHERE p.ClientID = c.ClientID AND p.LockboxFlag AND NOT p.IsDeleted
+                     ORDER BY p.Precedence, p.PostingCodeID LIMIT 1) pc ON true
+  WHERE NOT a.IsDeleted AND (a.AccountNumber = $1 OR (COALESCE($2, 0) <> 0 AND a.PriorAccountNumber = $1))
+    AND (COALESCE($3, '') = '' OR c.ClientCode = $3 OR c.ClientID::text = $3)
+  ORDER BY a.IsCurrent DESC, a.UnitAccountID DESC
+$$;
+
+-- ===== The data layer's own calls (CaliberData.Data) =====
+
+-- Data.UploadObject: UploadObject @BlobColumn, @TableName, @IDCol, @ID, @BLOB stores the bytes in that column of the row -> the row's id
+-- (a scalar). With no such row and an ID of 0 or less, a new row holding the bytes is added and its id handed back.
+CREATE OR REPLACE FUNCTION UploadObject(BlobColumn varchar, TableName varchar, IDCol varchar, ID integer, BLOB bytea) RETURNS TABLE (ObjectID integer)
+LANGUAGE plpgsql AS $$
+DECLARE n integer; v integer;
+BEGIN
+  EXECUTE format('UPDATE %I SET %I = $1 WHERE %I = $2', lower($2), lower($1), lower($3)) USING $5, $4;
+  GET DIAGNOSTICS n = ROW_COUNT;
+  IF n = 0 AND COALESCE($4, 0) <= 0 THEN
+    EXECUTE format('INSERT INTO %I (%I) VALUES ($1) RETURNING %I', lower($2), lower($1), lower($3)) USING $5 INTO v;
+    RETURN QUERY SELECT v;
+  ELSE
+    RETURN QUERY SELECT $4;
+  END IF;
+END $$;
+
+-- Data.DownloadObject: "EXEC DownloadObject ?, ?, ?, ?" (@BlobColumn, @TableName, @IDCol, @ID) -> the bytes kept in that column of the row.
+CREATE OR REPLACE FUNCTION DownloadObject(BlobColumn varchar, TableName varchar, IDCol varchar, ID integer) RETURNS TABLE (BLOB bytea)
+LANGUAGE plpgsql STABLE AS $$
+BEGIN
+  RETURN QUERY EXECUTE format('SELECT %I::bytea FROM %I WHERE %I = $1', lower($1), lower($2), lower($3)) USING $4;
+END $$;
+
+-- Data.ValidateAndConfirmToken: FinalizeAndValidateTransactionConfirmation @TCID, @Ret out marks the token's transaction written;
+-- Ret is false for a token that was never handed out.
+CREATE OR REPLACE FUNCTION FinalizeAndValidateTransactionConfirmation(TCID integer, OUT Ret boolean)
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE GLTransactionConfirmations t SET Success = true, ConfirmedDate = LOCALTIMESTAMP WHERE t.TCID = $1;
+  Ret := FOUND;
+END $$;
+
+-- ===== Templates, documents, general ledger, errors =====
+
+-- Functions.LoadTemplate / DataCore.Core / the printing engine / template editors: "EXEC LoadTemplate <TemplateID>" -> the template's row
+-- (Template(row)).
+CREATE OR REPLACE FUNCTION LoadTemplate(TemplateID integer) RETURNS SETOF Templates
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Templates t WHERE t.TemplateID = $1
+$$;
+
+-- CommonClasses.Document.Save: SaveDocumentWithDocBlobID @DocumentID .. @UserID, @DocBlobID, @NewID out adds or changes a document. A new
+-- document keeps its bytes in its own row (DocBlobID its own id) unless it names the row that holds them, whose bytes it then shares.
+CREATE OR REPLACE FUNCTION SaveDocumentWithDocBlobID(DocumentID integer, ItemID integer, ItemType integer, DocTitle varchar, UniqueName varchar,
+  DocPath text, AddedBy varchar, Extension varchar, UploadDate timestamp, DocType integer, DisplayOrder integer, DisplayOnWeb boolean,
+  UserID integer, DocBlobID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE($1, 0) > 0 THEN
+    UPDATE Documents d SET ItemID = $2, ItemType = $3, DocTitle = $4, UniqueName = $5, DocPath = $6, AddedBy = $7, Extension = $8, UploadDate = $9,
+      DocType = $10, DisplayOrder = $11, DisplayOnWeb = $12, DocBlobID = COALESCE($14, d.DocBlobID)
+    WHERE d.DocumentID = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO Documents (ItemID, ItemType, DocTitle, UniqueName, DocPath, AddedBy, Extension, UploadDate, DocType, DisplayOrder, DisplayOnWeb, DocBlobID, DocBLOB)
+    VALUES ($2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $14, (SELECT b.DocBLOB FROM Documents b WHERE b.DocumentID = $14))
+    RETURNING Documents.DocumentID INTO NewID;
+    UPDATE Documents d SET DocBlobID = NewID WHERE d.DocumentID = NewID AND d.DocBlobID IS NULL;
+  END IF;
+END $$;
+
+-- CaliberData.GeneralLedgerEntry.Save / GLData: [WriteGeneralLedgerEntry] @ClientID, @TransactionID, @AccountID, @Debit, @Amount, @CostCenterID,
+-- @Description, @LongDescription, @Reconciled, @ReconciledID, @PostingDate, @Source, @UserID, @NewID out writes one line of a GL transaction.
+CREATE OR REPLACE FUNCTION WriteGeneralLedgerEntry(ClientID integer, TransactionID integer, AccountID integer, Debit boolean, Amount numeric,
+  CostCenterID integer, Description text, LongDescription text, Reconciled boolean, ReconciledID integer, PostingDate timestamp, Source integer,
+  UserID integer, OUT NewID integer)
+LANGUAGE sql AS $$
+  INSERT INTO GeneralLedger (ClientID, TransactionID, AccountID, Debit, Amount, CostCenterID, Description, LongDescription, Reconciled, ReconciledID,
+    PostingDate, Source, CreatedBy, DateCreated, IsDeleted)
+  VALUES ($1, $2, $3, $4, $5, $6, $7, $8, COALESCE($9, false), $10, $11, $12, $13, LOCALTIMESTAMP, false)
+  RETURNING GeneralLedger.GLID
+$$;
+
+-- ErrorReporting.PrintErrors / CaliberPrinting: [CreatePrintErrorLog] @RefType, @RefID, @ErrorType, @ErrorMessage, @StackTrace, @UserID,
+-- @MachineName, @MachineUser records a print job's error.
+CREATE OR REPLACE FUNCTION CreatePrintErrorLog(RefType integer, RefID integer, ErrorType integer, ErrorMessage text, StackTrace text, UserID integer,
+  MachineName varchar, MachineUser varchar) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO PrintErrorLog (RefType, RefID, ErrorType, ErrorMessage, StackTrace, UserID, MachineName, MachineUser) VALUES ($1, $2, $3, $4, $5, $6, $7, $8)
+$$;
+
+-- frmManagementCompanySettings (auto fines turned on): "EXEC SetAllOpenViolationsToAllowAutoFines" lets the violations still open (open,
+-- monitored, past due) be fined automatically from today.
+CREATE OR REPLACE FUNCTION SetAllOpenViolationsToAllowAutoFines() RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Violations v SET AutoFines = true, AutoFineStartDate = CURRENT_DATE WHERE NOT v.IsDeleted AND v.Status IN (0, 2, 4) AND NOT COALESCE(v.AutoFines, false)
+$$;
+
+-- ===== Main window: e-mail, positive pay, account numbers =====
+
+-- frmMain (after the login): "EXEC HasLocalEmailSettings <EmployeeID>" -> whether the employee has e-mail settings of their own.
+CREATE OR REPLACE FUNCTION HasLocalEmailSettings(EmployeeID integer) RETURNS TABLE (HasSettings boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT EXISTS (SELECT 1 FROM EmailSettings s WHERE s.EmployeeID = $1 AND NOT COALESCE(s.IsGlobal, false))
+$$;
+
+-- frmMain (an e-mail dropped on the main window): "EXEC FindRefIDAndRefTypeFromEmail <Email>" -> the homeowner contacts (RefType 24) and
+-- vendors (14) with that address: RefType, RefID, DisplayName.
+CREATE OR REPLACE FUNCTION FindRefIDAndRefTypeFromEmail(Email varchar) RETURNS TABLE (RefType integer, RefID integer, DisplayName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT 24, c.ContactID, COALESCE(c.DisplayName, trim(COALESCE(c.FirstName, '') || ' ' || COALESCE(c.LastName, '')))::varchar FROM Contacts c
+  WHERE NOT c.IsDeleted AND (lower(c.Email1) = lower($1) OR lower(c.Email2) = lower($1) OR lower(c.Email) = lower($1)
+    OR EXISTS (SELECT 1 FROM Emails e WHERE e.RefType = 24 AND e.RefID = c.ContactID AND NOT e.IsDeleted AND lower(e.Email) = lower($1)))
+  UNION
+  SELECT 14, v.VendorID, v.CompanyName::varchar FROM Vendors v WHERE NOT v.IsDeleted AND lower(v.Email) = lower($1)
+  ORDER BY 1, 2
+$$;
+
+-- frmMain (AP > Create Positive Pay File): "EXEC [LoadBanksForPP]" -> the banks that take positive pay files: BankID, Name, Branch, PPOutputType.
+CREATE OR REPLACE FUNCTION LoadBanksForPP() RETURNS SETOF Banks
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM Banks b WHERE NOT b.IsDeleted AND NOT COALESCE(b.NoPositivePay, false) AND COALESCE(b.PPOutputType, 0) > 0 ORDER BY b.Name, b.Branch
+$$;
+
+-- frmMain / frmChangeOwnerWizard / the unit import: "EXEC GenerateNewAccountNumber <UnitID>, <OldAccountNumber>" -> the next account number
+-- of the home's association ("number|read only" where the association numbers its accounts itself).
+CREATE OR REPLACE FUNCTION GenerateNewAccountNumber(UnitID integer, OldAccountNumber varchar) RETURNS TABLE (AccountNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT (n.AccountNumber || '|' || CASE WHEN COALESCE(c.AccountNumbersRun, false) THEN '1' ELSE '0' END)::varchar
+  FROM Units u JOIN Clients c ON c.ClientID = u.ClientID, GetNextAvailableAccountNumber(u.ClientID, u.GroupID, u.UnitID) n
+  WHERE u.UnitID = $1
+$$;
+
+-- ===== Report category order, pictures, plat shapes =====
+
+-- frmCategoryOrder: "EXEC LoadClientAccountCategories <ClientID>" -> the account categories the association's accounts use (its own and the
+-- shared ones) with the order its reports list them in: AcctCategoryID, CategoryName, ReportDisplayOrder.
+CREATE OR REPLACE FUNCTION LoadClientAccountCategories(ClientID integer) RETURNS TABLE (AcctCategoryID integer, CategoryName varchar, ReportDisplayOrder integer)
+LANGUAGE sql STABLE AS $$
+  SELECT c.AcctCategoryID, c.CategoryName::varchar, COALESCE(o.ReportDisplayOrder, c.DisplayOrder, 0)
+  FROM AccountCategories c LEFT JOIN ClientAccountCategoryReportOrder o ON o.ClientID = $1 AND o.AcctCategoryID = c.AcctCategoryID
+  WHERE NOT c.IsDeleted AND (c.ClientID = $1 OR COALESCE(c.ClientID, 0) = 0)
+  ORDER BY 3, 2
+$$;
+
+-- frmCategoryOrder: "EXEC SaveReportCategoryOrder <AcctCategoryID>, <ClientID>, <Order>" keeps one category's place.
+CREATE OR REPLACE FUNCTION SaveReportCategoryOrder(AcctCategoryID integer, ClientID integer, ReportDisplayOrder integer) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO ClientAccountCategoryReportOrder (ClientID, AcctCategoryID, ReportDisplayOrder) VALUES ($2, $1, $3)
+  ON CONFLICT (ClientID, AcctCategoryID) DO UPDATE SET ReportDisplayOrder = EXCLUDED.ReportDisplayOrder
+$$;
+
+-- frmUnitDetailsNew / Functions: "EXEC LoadPicsAndRecs <PicRecType>, <RefType>, <RefID>, <NewestFirst 1|0>" -> the object's pictures
+-- (0) or recordings (1) (PicRec(row)), in their order or the newest first.
+CREATE OR REPLACE FUNCTION LoadPicsAndRecs(PicRecType integer, RefType integer, RefID integer, NewestFirst integer) RETURNS SETOF PicRecs
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM PicRecs p WHERE p.PicRecType = $1 AND p.RefType = $2 AND p.RefID = $3 AND NOT p.IsDeleted
+  ORDER BY CASE WHEN COALESCE($4, 0) <> 0 THEN -p.PicRecID ELSE p.DisplayOrder END, p.PicRecID
+$$;
+
+-- Functions.GetPolyDataFromID: "EXEC LoadPolyDataForID <ItemType>, <RefID>" -> the shape the object has on its group's plat map (a scalar).
+CREATE OR REPLACE FUNCTION LoadPolyDataForID(ItemType integer, RefID integer) RETURNS TABLE (PolyData text)
+LANGUAGE sql STABLE AS $$
+  SELECT m.PolyData::text FROM PlatMappings m WHERE m.ItemType = $1 AND m.RefID = $2 AND NOT COALESCE(m.IsDeleted, false) ORDER BY m.PolyID DESC LIMIT 1
+$$;
+
+-- ===== API change log, statements, letter e-mails =====
+
+-- Functions.LoadAPIChangeLog (ucDXAPIChangeLog): "EXEC GetAPIChangeLog <TableName>, <ID>" -> the API's changes to that record: ChangeDate,
+-- FieldName, OldValue, NewValue, Username, newest first.
+CREATE OR REPLACE FUNCTION GetAPIChangeLog(TableName varchar, ID integer) RETURNS SETOF APIChangeLog
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM APIChangeLog l WHERE lower(l.TableName) = lower($1) AND l.RefID = $2 ORDER BY l.ChangeDate DESC, l.ChangeID DESC
+$$;
+
+-- Functions (statement letters): "EXEC GetStatementData <UnitAccountID>, <FromDate>, <ToDate>" -> the account's charges and payments after
+-- the previous statement up to this one: Date, Description, Amount.
+CREATE OR REPLACE FUNCTION GetStatementData(UnitAccountID integer, FromDate timestamp, ToDate timestamp)
+RETURNS TABLE ("Date" timestamp, Description text, Amount numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT t.PostingDate, COALESCE(NULLIF(t.Description::text, ''), pc.LineItemDescription::text), t.Amount::numeric
+  FROM ARTransactions t LEFT JOIN PostingCodes pc ON pc.PostingCodeID = t.PostingCodeID
+  WHERE t.UnitAccountID = $1 AND NOT t.IsDeleted AND t.PostingDate > $2 AND t.PostingDate <= $3
+  ORDER BY t.PostingDate, t.ARTransactionID
+$$;
+
+-- The e-mail of a letter: the recipient (a homeowner contact 24, an owner account 13 (its primary owner), a vendor 14 or a client contact 25),
+-- the association's manager and the association.
+CREATE OR REPLACE FUNCTION shell_letter_email_parameters(RecipientType integer, RecipientID integer, ClientID integer, GroupID integer)
+RETURNS TABLE (RecipientEmail varchar, RecipientName varchar, ManagerName varchar, ManagerEmail varchar, ClientName varchar)
+LANGUAGE sql STABLE AS $$
+  WITH r AS (
+    SELECT COALESCE(NULLIF(c.Email1, ''), c.Email)::varchar AS Email, COALESCE(c.DisplayName, trim(COALESCE(c.FirstName, '') || ' ' || COALESCE(c.LastName, '')))::varchar AS Name
+    FROM Contacts c
+    WHERE ($1 = 24 AND c.ContactID = $2)
+       OR ($1 = 13 AND c.ContactID = (SELECT l.ContactID FROM LinkContactToUnitAccount l WHERE l.UnitAccountID = $2 AND NOT l.IsDeleted
+                                      ORDER BY l.IsPrimary DESC, l.ContactID LIMIT 1))
+    UNION ALL SELECT v.Email::varchar, v.CompanyName::varchar FROM Vendors v WHERE $1 = 14 AND v.VendorID = $2
+    UNION ALL SELECT NULL::varchar, cc.Name::varchar FROM ClientContacts cc WHERE $1 = 25 AND cc.ClientContactID = $2)
+  SELECT r.Email, r.Name, trim(COALESCE(e.FirstName, '') || ' ' || COALESCE(e.LastName, ''))::varchar, e.Email::varchar, cl.ClientName::varchar
+  FROM r LEFT JOIN Clients cl ON cl.ClientID = $3 LEFT JOIN Employees e ON e.EmployeeID = cl.ManagerID
+  LIMIT 1
+$$;
+
+-- Functions.GetEmailParameters / CaliberPrinting: "EXEC GetLetterEmailParameters <RecipientType>, <RecipientID>, <ClientID>, <GroupID>".
+CREATE OR REPLACE FUNCTION GetLetterEmailParameters(RecipientType integer, RecipientID integer, ClientID integer, GroupID integer)
+RETURNS TABLE (RecipientEmail varchar, RecipientName varchar, ManagerName varchar, ManagerEmail varchar, ClientName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM shell_letter_email_parameters($1, $2, $3, $4)
+$$;
+
+-- Functions.GetDelinquencyEmailParameters / CaliberPrinting: "EXEC GetDelinquencyLetterEmailParameters <RecipientType>, <RecipientID>,
+-- <ClientID>, <GroupID>" -> the same for a delinquency letter.
+CREATE OR REPLACE FUNCTION GetDelinquencyLetterEmailParameters(RecipientType integer, RecipientID integer, ClientID integer, GroupID integer)
+RETURNS TABLE (RecipientEmail varchar, RecipientName varchar, ManagerName varchar, ManagerEmail varchar, ClientName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM shell_letter_email_parameters($1, $2, $3, $4)
+$$;
+
+-- ===== Custom file formats (UtilityClasses.CustomFile, frmCustomValidationOutput) =====
+
+-- CustomFile.Save: [SaveCustomFileOutput] @CustomFileID .. @UserID, @NewID out -> the format's id (also the scalar the caller reads).
+CREATE OR REPLACE FUNCTION SaveCustomFileOutput(CustomFileID integer, OutputName text, FileName text, AccountNumberType integer, Delimiter text,
+  UseDefaultHeaders boolean, HeadersEnabled boolean, HeaderString text, FootersEnabled boolean, FooterString text, LineReturnsEnabled boolean,
+  CustomExtension text, FileType integer, ExtType integer, IncludeBothOwners boolean, IncludePriorOwners boolean, ChildFileID integer,
+  VisibleToCustomer boolean, IsDeleted boolean, UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE($1, 0) > 0 THEN
+    UPDATE CustomFileOutputs o SET OutputName = $2, CustomFileName = $3, AccountNumberType = $4, Delimiter = $5, UseDefaultHeaders = $6,
+      HeadersEnabled = $7, HeaderString = $8, FootersEnabled = $9, FooterString = $10, LineReturnsEnabled = $11, CustomExtension = $12,
+      OutputType = $13, CustomFileType = $13, ExtensionType = $14, IncludeBothOwners = $15, IncludePriorOwners = $16, ChildFileID = $17,
+      VisibleToCustomer = $18, IsDeleted = $19, ModifiedBy = $20, LastModified = LOCALTIMESTAMP
+    WHERE o.CustomFileID = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO CustomFileOutputs (OutputName, CustomFileName, AccountNumberType, Delimiter, UseDefaultHeaders, HeadersEnabled, HeaderString,
+      FootersEnabled, FooterString, LineReturnsEnabled, CustomExtension, OutputType, CustomFileType, ExtensionType, IncludeBothOwners,
+      IncludePriorOwners, ChildFileID, VisibleToCustomer, IsDeleted, ModifiedBy, LastModified)
+    VALUES ($2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, $13, $14, $15, $16, $17, $18, $19, $20, LOCALTIMESTAMP)
+    RETURNING CustomFileOutputs.CustomFileID INTO NewID;
+  END IF;
+END $$;
+
+-- CustomFile / frmMain: [LoadCustomOutputWithID] @CustomFileID -> the format's row (CustomFile(row)).
+CREATE OR REPLACE FUNCTION LoadCustomOutputWithID(CustomFileID integer) RETURNS SETOF CustomFileOutputs
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM CustomFileOutputs o WHERE o.CustomFileID = $1
+$$;
+
+-- frmCustomValidationOutput: [LoadCustomStopFiles] -> the stop file formats (type 3) a validation file may name.
+CREATE OR REPLACE FUNCTION LoadCustomStopFiles() RETURNS SETOF CustomFileOutputs
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM CustomFileOutputs o WHERE o.CustomFileType = 3 AND NOT o.IsDeleted ORDER BY o.OutputName
+$$;
+
+-- frmCustomValidationOutput: [LoadCustomFileColumns] @OutputType, @Defaults -> the columns a format may hold: CustomColumnID, ColumnName,
+-- Description, DataColumnName, IsDefault (with @Defaults the default ones too, else those that are not).
+CREATE OR REPLACE FUNCTION LoadCustomFileColumns(OutputType integer, Defaults boolean)
+RETURNS TABLE (CustomColumnID integer, ColumnName text, Description text, DataColumnName text, IsDefault boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT c.CustomColumnID, c.ColumnName, c.Description, c.DataColumnName, c.IsDefault FROM CustomFileColumns c
+  WHERE NOT c.IsDeleted AND (COALESCE($2, false) OR NOT c.IsDefault) ORDER BY c.ColumnName
+$$;
+
+-- CustomFileColumn.Save: [SaveCustomFileColumn] @CustomColumnID, @ColumnName, @Description, @DataColumnName, @UserID, @IsDeleted, @NewID -> id.
+CREATE OR REPLACE FUNCTION SaveCustomFileColumn(CustomColumnID integer, ColumnName text, Description text, DataColumnName text, UserID integer,
+  IsDeleted boolean, INOUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE($1, 0) > 0 THEN
+    UPDATE CustomFileColumns c SET ColumnName = $2, Description = $3, DataColumnName = $4, ModifiedBy = $5, LastModified = LOCALTIMESTAMP, IsDeleted = $6
+    WHERE c.CustomColumnID = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO CustomFileColumns (ColumnName, Description, DataColumnName, ModifiedBy, LastModified, IsDeleted) VALUES ($2, $3, $4, $5, LOCALTIMESTAMP, $6)
+    RETURNING CustomFileColumns.CustomColumnID INTO NewID;
+  END IF;
+END $$;
+
+-- The settings of a format's columns with each column's names (CustomFileColumnSetting(row)).
+CREATE OR REPLACE VIEW CustomFileColumnSettingDetail AS
+  SELECT s.*, c.ColumnName, c.DataColumnName, c.Description, c.IsDefault
+  FROM CustomFileColumnSettings s JOIN CustomFileColumns c ON c.CustomColumnID = s.CustomColumnID;
+
+-- CustomFile.loadColumns / frmCustomValidationOutput: [LoadAllCustomFileColumnSettings] @FileID -> the format's columns, in position order.
+CREATE OR REPLACE FUNCTION LoadAllCustomFileColumnSettings(FileID integer) RETURNS SETOF CustomFileColumnSettingDetail
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM CustomFileColumnSettingDetail s WHERE s.FileID = $1 AND NOT s.IsDeleted ORDER BY s.ColumnPositionID, s.CustomFileColumnID
+$$;
+
+-- CustomFileColumn: [LoadCustomFileColumnSettings] @ColumnID, @FileID -> the column's settings in that format.
+CREATE OR REPLACE FUNCTION LoadCustomFileColumnSettings(ColumnID integer, FileID integer) RETURNS SETOF CustomFileColumnSettingDetail
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM CustomFileColumnSettingDetail s WHERE s.CustomColumnID = $1 AND s.FileID = $2 AND NOT s.IsDeleted ORDER BY s.CustomFileColumnID
+$$;
+
+-- CustomFileColumnSetting.Save: [SaveCustomFileColumnSettings] @ColumnSettingsID .. @IsDeleted, @NewID (in/out) -> the settings' id.
+CREATE OR REPLACE FUNCTION SaveCustomFileColumnSettings(ColumnSettingsID integer, CustomColumnID integer, FileID integer, FieldLengthType integer,
+  FieldLength integer, FillChar text, FillType integer, DblQuote boolean, ColumnPositionID integer, TransformType integer, ParsingExpression text,
+  FormattedOutput text, AllowSpecialChars boolean, InsertDecimal boolean, UserID integer, IsDeleted boolean, INOUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF COALESCE($1, 0) > 0 THEN
+    UPDATE CustomFileColumnSettings s SET CustomColumnID = $2, FileID = $3, FieldLengthType = $4, FieldLength = $5, FillChar = $6, FillType = $7,
+      DblQuote = $8, ColumnPositionID = $9, TransformType = $10, ParsingExpression = $11, FormattedOutput = $12, AllowSpecialChars = $13,
+      InsertDecimal = $14, ModifiedBy = $15, LastModified = LOCALTIMESTAMP, IsDeleted = $16
+    WHERE s.CustomFileColumnID = $1;
+    NewID := $1;
+  ELSE
+    INSERT INTO CustomFileColumnSettings (CustomColumnID, FileID, FieldLengthType, FieldLength, FillChar, FillType, DblQuote, ColumnPositionID,
+      TransformType, ParsingExpression, FormattedOutput, AllowSpecialChars, InsertDecimal, ModifiedBy, LastModified, IsDeleted)
+    VALUES ($2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, $14, $15, LOCALTIMESTAMP, $16) RETURNING CustomFileColumnSettings.CustomFileColumnID INTO NewID;
+  END IF;
+END $$;
+
+-- ===== Delinquency stage order, interest runs =====
+
+-- frmMain (delinquency run, super advance) / frmConfigDelinquencyStageOrder: "EXEC [LoadDelinquencyStagesForProcessOrder]" -> every
+-- process's stages in the company's order: StageID, ProcessID, ProcessName, StageName, StageCode ...
+CREATE OR REPLACE FUNCTION LoadDelinquencyStagesForProcessOrder()
+RETURNS TABLE (StageID integer, ProcessID integer, ProcessName varchar, StageName varchar, StageCode varchar, DisplayOrder integer, MasterDisplayOrder integer)
+LANGUAGE sql STABLE AS $$
+  SELECT s.StageID, s.ProcessID, p.ProcessName::varchar, s.StageName::varchar, s.StageCode::varchar, s.DisplayOrder, s.MasterDisplayOrder
+  FROM DelinquencyStages s JOIN DelinquencyProcesses p ON p.ProcessID = s.ProcessID AND NOT p.IsDeleted
+  WHERE NOT COALESCE(s.IsDeleted, false)
+  ORDER BY COALESCE(s.MasterDisplayOrder, 2147483647), p.ProcessOrder, p.ProcessName, s.DisplayOrder, s.StageID
+$$;
+
+-- frmMain (AR > Run Interest) / frmConfigureRunInterestProcesses / frmConfigureInterestProcess: "EXEC LoadRunInterestProcesses" -> the
+-- global interest run processes: RunProcessID, ProcessName, Description, LastRun.
+CREATE OR REPLACE FUNCTION LoadRunInterestProcesses() RETURNS SETOF InterestRunProcesses
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM InterestRunProcesses r WHERE NOT r.IsDeleted ORDER BY r.ProcessName, r.RunProcessID
+$$;
+
+-- frmMain: "EXEC LoadClientIDsLinkedToInterestRunProcessID <RunProcessID>" -> the associations whose interest processes the run includes.
+CREATE OR REPLACE FUNCTION LoadClientIDsLinkedToInterestRunProcessID(RunProcessID integer) RETURNS TABLE (ClientID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT DISTINCT p.ClientID FROM LinkInterestProcessToInterestRunProcess l JOIN InterestProcesses p ON p.ProcessID = l.ProcessID AND NOT p.IsDeleted
+  WHERE l.RunProcessID = $1 ORDER BY p.ClientID
+$$;
+
+-- frmMain: "EXEC LoadInterestProcessesForClientsList <'12|40|7'>" -> the interest processes of those associations: ProcessID, ClientID.
+CREATE OR REPLACE FUNCTION LoadInterestProcessesForClientsList(ClientIDs varchar) RETURNS TABLE (ProcessID integer, ClientID integer, ProcessName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT p.ProcessID, p.ClientID, p.ProcessName::varchar FROM InterestProcesses p
+  WHERE NOT p.IsDeleted AND p.ClientID::text = ANY (string_to_array(COALESCE($1, ''), '|'))
+  ORDER BY p.ClientID, p.ProcessID
+$$;
+
+-- ===== 1099 and 1096 (frmMain, AP menu) =====
+
+-- What an association paid each vendor that takes a 1099 in a period: its payments to the vendor (PayeeType 14), not voided, and the
+-- vendor's 1099 adjustments of the period.
+CREATE OR REPLACE FUNCTION shell_vendor_1099_amounts(ClientID integer, PeriodStart timestamp, PeriodEnd timestamp)
+RETURNS TABLE (VendorID integer, Amount numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT x.VendorID, sum(x.Amount)::numeric FROM (
+    SELECT p.PayeeID AS VendorID, p.Amount FROM Payments p
+    WHERE p.ClientID = $1 AND p.PayeeType = 14 AND NOT p.IsDeleted AND NOT COALESCE(p.Voided, false) AND p.PaymentDate >= $2 AND p.PaymentDate < $3 + interval '1 day'
+    UNION ALL
+    SELECT a.VendorID, a.Amount FROM Vendor1099 a
+    WHERE a.ClientID = $1 AND NOT a.IsDeleted AND a.PostingDate >= $2 AND a.PostingDate < $3 + interval '1 day') x
+  JOIN Vendors v ON v.VendorID = x.VendorID AND v.Requires1099 AND NOT v.IsDeleted
+  GROUP BY x.VendorID
+$$;
+
+-- frmMain (AP > 1099 output): [GetVendor1099Data] @ClientID, @TreatCDInvoicesAsStandard, @PeriodStart, @PeriodEnd -> a row per vendor paid in the
+-- period that takes a 1099: the vendor (recipient), its 1099 type and amount, and the association (payer).
+CREATE OR REPLACE FUNCTION GetVendor1099Data(ClientID integer, TreatCDInvoicesAsStandard boolean, PeriodStart timestamp, PeriodEnd timestamp)
+RETURNS TABLE (ClientID integer, VendorID integer, CompanyName varchar, DBA varchar, Type1099 integer, Amount numeric, FederalTaxID varchar,
+  IsSoleProprietor boolean, SoleProprietorName varchar, SSNum varchar, RemitAddress1 varchar, RemitAddress2 varchar, RemitCity varchar,
+  RemitState varchar, RemitZip varchar, RemitCountry varchar, LegalName varchar, EIN varchar, StateTaxID varchar, BillingAddress1 varchar,
+  BillingAddress2 varchar, BillingCity varchar, BillingState varchar, BillingZip varchar, BillingCountry varchar, BillingPhone varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, v.VendorID, v.CompanyName::varchar, v.DBA::varchar, COALESCE(v.Type1099, 0), a.Amount,
+    COALESCE(NULLIF(v.FedTaxID::text, ''), v.EIN::text)::varchar, COALESCE(v.IsSoleProprietor, false), v.SoleProprietorName::varchar, v.SSNum::varchar,
+    COALESCE(NULLIF(v.RemitAddress1::text, ''), v.Address1::text)::varchar, CASE WHEN COALESCE(v.RemitAddress1::text, '') <> '' THEN v.RemitAddress2::text ELSE v.Address2::text END::varchar,
+    COALESCE(NULLIF(v.RemitCity::text, ''), v.City::text)::varchar, COALESCE(NULLIF(v.RemitState::text, ''), v.State::text)::varchar,
+    COALESCE(NULLIF(v.RemitZip::text, ''), v.Zip::text)::varchar, COALESCE(NULLIF(v.RemitCountry::text, ''), v.Country::text)::varchar,
+    c.LegalName::varchar, c.EIN::varchar, c.StateTaxID::varchar, c.BillingAddress1::varchar, c.BillingAddress2::varchar, c.BillingCity::varchar,
+    c.BillingState::varchar, c.BillingZip::varchar, c.BillingCountry::varchar, c.BillingPhone::varchar
+  FROM shell_vendor_1099_amounts($1, $3, $4) a JOIN Vendors v ON v.VendorID = a.VendorID JOIN Clients c ON c.ClientID = $1
+  ORDER BY v.CompanyName
+$$;
+
+-- frmMain (AP > 1096 output): [GetVendor1096Data] @ClientID, @TreatCDInvoicesAsStandard, @PeriodStartDate, @PeriodEndDate -> the association's
+-- 1096 summary per form (DocType 1 1099-NEC, 2 1099-MISC): TotalForms, TotalAmount, the association as filer and the 1096 printer's offsets.
+CREATE OR REPLACE FUNCTION GetVendor1096Data(ClientID integer, TreatCDInvoicesAsStandard boolean, PeriodStartDate timestamp, PeriodEndDate timestamp)
+RETURNS TABLE (ClientID integer, DocType integer, TotalForms integer, TotalAmount numeric, LegalName varchar, EIN varchar, BillingAddress1 varchar,
+  BillingAddress2 varchar, BillingCity varchar, BillingState varchar, BillingZip varchar, BillingCountry varchar, AdjUpDown numeric, AdjRightLeft numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, t.DocType, count(*)::integer, sum(d.Amount)::numeric, c.LegalName::varchar, c.EIN::varchar, c.BillingAddress1::varchar,
+    c.BillingAddress2::varchar, c.BillingCity::varchar, c.BillingState::varchar, c.BillingZip::varchar, c.BillingCountry::varchar,
+    (SELECT s.AdjUpDown FROM PrinterSettings s WHERE s.DocType = 3 ORDER BY s.PrinterSettingID LIMIT 1)::numeric,
+    (SELECT s.AdjRightLeft FROM PrinterSettings s WHERE s.DocType = 3 ORDER BY s.PrinterSettingID LIMIT 1)::numeric
+  FROM GetVendor1099Data($1, $2, $3, $4) d
+  CROSS JOIN LATERAL (SELECT CASE WHEN d.Type1099 = 0 THEN 1 ELSE 2 END AS DocType) t
+  JOIN Clients c ON c.ClientID = d.ClientID
+  GROUP BY c.ClientID, t.DocType, c.LegalName, c.EIN, c.BillingAddress1, c.BillingAddress2, c.BillingCity, c.BillingState, c.BillingZip, c.BillingCountry
+  ORDER BY t.DocType
+$$;
+
+-- ===== ACH files (frmMain, frmBankManagement) =====
+
+-- frmBankManagement / frmMain (AR > ACH file): "EXEC GetACHClientsPerBank <BankID>" -> the associations with homeowner ACH plans drafted
+-- through the bank, once for the plans set up in the program and once for those from the web site (FromWeb): ClientID, ClientName, EIN,
+-- ACHCount, BankAccountNumber (the association's ACH account), Active, IsTrainingClient.
+CREATE OR REPLACE FUNCTION GetACHClientsPerBank(BankID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, EIN varchar, FromWeb boolean, ACHCount integer, BankAccountNumber varchar, Active boolean,
+  IsTrainingClient boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT p.ClientID, p.ClientName, p.EIN, COALESCE(p.FromWeb, false), count(*)::integer,
+    (SELECT a.BankAccountNumber FROM Accounts a WHERE a.ClientID = p.ClientID AND a.BankID = $1 AND a.ACHAccount AND NOT a.IsDeleted ORDER BY a.AccountID LIMIT 1)::varchar,
+    bool_or(p.Active), COALESCE((SELECT c.IsTrainingClient FROM Clients c WHERE c.ClientID = p.ClientID), false)
+  FROM ach_plans($1, NULL, 0) p
+  GROUP BY p.ClientID, p.ClientName, p.EIN, COALESCE(p.FromWeb, false)
+  ORDER BY p.ClientName, 4
+$$;
+
+-- The AP payments made by ACH (PaymentType 7) from accounts at the bank up to a date that are in no ACH batch yet, with the payee's ACH
+-- bank details.
+CREATE OR REPLACE FUNCTION GetOutgoingACHClientItemsPerBank(BankID integer, EndDate timestamp)
+RETURNS TABLE (PaymentID integer, ClientID integer, ClientName varchar, EIN varchar, PayeeID integer, PayeeType integer, PayeeName varchar, Amount numeric,
+  PaymentDate timestamp, ACHRoutingNumber varchar, ACHAccountNumber varchar, ACHDisplayName varchar, ACHIdentifier varchar, ACHCompanyID varchar,
+  BankAccountNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT p.PaymentID, c.ClientID, c.ClientName::varchar, c.EIN::varchar, p.PayeeID, p.PayeeType, p.PayeeName::varchar, p.Amount::numeric, p.PaymentDate,
+    v.ACHRoutingNumber::varchar, v.ACHAccountNumber::varchar, COALESCE(NULLIF(v.CheckDisplayName::text, ''), p.PayeeName::text)::varchar,
+    COALESCE(NULLIF(v.VendorCode::text, ''), p.PayeeID::text)::varchar, a.ACHCompanyIDString::varchar, a.BankAccountNumber::varchar
+  FROM Payments p JOIN Accounts a ON a.AccountID = p.AccountID AND a.BankID = $1
+  JOIN Clients c ON c.ClientID = p.ClientID
+  LEFT JOIN Vendors v ON p.PayeeType = 14 AND v.VendorID = p.PayeeID
+  WHERE p.PaymentType = 7 AND NOT p.IsDeleted AND NOT COALESCE(p.Voided, false) AND p.PaymentDate < $2 + interval '1 day'
+    AND NOT EXISTS (SELECT 1 FROM PaymentACHBatchItems i WHERE i.PaymentID = p.PaymentID AND NOT i.IsDeleted)
+  ORDER BY c.ClientName, p.PaymentDate, p.PaymentID
+$$;
+
+-- frmMain (AP > outgoing ACH file): "EXEC GetOutgoingACHClientsPerBank <BankID>, <EndDate>" -> the associations with such payments.
+CREATE OR REPLACE FUNCTION GetOutgoingACHClientsPerBank(BankID integer, EndDate timestamp)
+RETURNS TABLE (ClientID integer, ClientName varchar, EIN varchar, Active boolean, PaymentCount integer, Amount numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT i.ClientID, i.ClientName, i.EIN, NOT COALESCE(c.InActive, false), count(*)::integer, sum(i.Amount)
+  FROM GetOutgoingACHClientItemsPerBank($1, $2) i JOIN Clients c ON c.ClientID = i.ClientID
+  GROUP BY i.ClientID, i.ClientName, i.EIN, c.InActive ORDER BY i.ClientName
+$$;
+
+-- ucAdmin (an invoice alert, when GetClientIDForInvoice fails): "SELECT * FROM dbo.[udfGetAssignedClients](<UserID>)" -> the associations the
+-- user may work in (as LoadAllAssignedClients: every association not deleted).
+CREATE OR REPLACE FUNCTION udfGetAssignedClients(UserID integer) RETURNS TABLE (ClientID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID FROM Clients c WHERE NOT c.IsDeleted ORDER BY c.ClientID
+$$;
