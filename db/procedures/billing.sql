@@ -803,3 +803,102 @@ LANGUAGE sql AS $$
   WHERE u.ClientID = p_ClientID AND NOT COALESCE(u.IsDeleted, false)
   ORDER BY g.GroupName, u.LotNumber, u.UnitNumber, u.UnitID;
 $$;
+
+-- ===================================================================== transaction accounts and AR entries (bill-ledger)
+
+-- frmTransactionAccount, frmRentalUnitTransactionAccount (a refund's invoice): "FindExistingInvoice" (@PayeeID, @Amount,
+-- @UnitAccountID) -> the payee's open refund invoices of that amount for the account (its number in the line's
+-- description), one row per line item, the rows of an invoice together.
+CREATE OR REPLACE FUNCTION FindExistingInvoice(p_PayeeID integer, p_Amount numeric, p_UnitAccountID integer)
+RETURNS TABLE (InvoiceID integer, InvoiceNumber varchar, InvoiceDate timestamp, Amount numeric(19,4), PaymentGLAccountID integer,
+               LineItemID integer, ExpenseGLAccountID integer, LineItemAmount numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT i.InvoiceID, i.InvoiceNumber, i.InvoiceDate, i.Amount, i.PaymentGLAccountID, li.LineItemID, li.ExpenseGLAccountID, li.Amount
+  FROM Invoices i JOIN InvoiceLineItems li ON li.InvoiceID = i.InvoiceID AND NOT COALESCE(li.IsDeleted, false)
+  WHERE i.PayeeID = p_PayeeID AND i.Amount = p_Amount AND NOT COALESCE(i.IsDeleted, false) AND NOT COALESCE(i.Voided, false)
+    AND EXISTS (SELECT 1 FROM InvoiceLineItems l2 JOIN UnitAccounts ua ON ua.UnitAccountID = p_UnitAccountID
+                WHERE l2.InvoiceID = i.InvoiceID AND l2.Description LIKE '%Acct #: ' || ua.AccountNumber || '-%')
+  ORDER BY i.InvoiceID, li.LineItemID;
+$$;
+
+-- frmTransactionAccount, frmRentalUnitTransactionAccount (reversing an entry sent to the collections firm):
+-- "EXEC iColligoReversePosting refNumber" -> the firm's transaction of that number is no longer posted.
+CREATE OR REPLACE FUNCTION iColligoReversePosting(p_RefNumber integer)
+RETURNS integer LANGUAGE sql AS $$
+  UPDATE iColligoTransactions SET Posted = false, ARTransactionID = NULL WHERE AccountTransID = p_RefNumber;
+  SELECT 0;
+$$;
+
+-- frmTransactionAccount, frmRentalUnitTransactionAccount, frmDelinquencyViewer (starting a delinquency):
+-- "EXEC [LoadClientDelinquencySettingsByClient] clientID" -> the client's process links (DPLinks) and fee type
+-- links (DFTLinks) to posting codes: two result sets, each handed over as a cursor.
+CREATE OR REPLACE FUNCTION LoadClientDelinquencySettingsByClient(p_ClientID integer)
+RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+BEGIN
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadclientdelinquencysettingsbyclient_dp') THEN EXECUTE 'CLOSE loadclientdelinquencysettingsbyclient_dp'; END IF;
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadclientdelinquencysettingsbyclient_dft') THEN EXECUTE 'CLOSE loadclientdelinquencysettingsbyclient_dft'; END IF;
+  EXECUTE format('DECLARE loadclientdelinquencysettingsbyclient_dp CURSOR WITH HOLD FOR
+    SELECT l.DelinquencyProcessID, l.ClientID, l.PostingCodeID FROM LinkClientPCtoDelinquencyProcess l WHERE l.ClientID = %s ORDER BY l.DelinquencyProcessID', COALESCE(p_ClientID, 0));
+  EXECUTE format('DECLARE loadclientdelinquencysettingsbyclient_dft CURSOR WITH HOLD FOR
+    SELECT l.FeeTypeID, l.ClientID, l.PostingCodeID FROM LinkClientPCtoDelinquencyFeeType l WHERE l.ClientID = %s ORDER BY l.FeeTypeID', COALESCE(p_ClientID, 0));
+  RETURN NEXT 'loadclientdelinquencysettingsbyclient_dp';
+  RETURN NEXT 'loadclientdelinquencysettingsbyclient_dft';
+END $$;
+
+-- The same callers, FrmGroupedDelinquency: "EXEC [LoadClientProcessOverride] clientID, processID" -> the client's
+-- override of the process (days to start, balances, fee cost center).
+CREATE OR REPLACE FUNCTION LoadClientProcessOverride(p_ClientID integer, p_ProcessID integer)
+RETURNS TABLE (ID integer, ClientID integer, DelinquencyProcessID integer, DaysToStartProcess integer, MinimumBalance numeric(19,4),
+               MaximumBalance numeric(19,4), FeeCostCenterOption integer, FeeCostCenterID integer)
+LANGUAGE sql AS $$
+  SELECT o.ID, o.ClientID, o.DelinquencyProcessID, o.DaysToStartProcess, o.MinimumBalance, o.MaximumBalance, COALESCE(o.FeeCostCenterOption, 0), COALESCE(o.FeeCostCenterID, 0)
+  FROM DelinquencyProcessOverrides o
+  WHERE o.ClientID = p_ClientID AND o.DelinquencyProcessID = p_ProcessID AND NOT COALESCE(o.IsDeleted, false) ORDER BY o.ID;
+$$;
+
+-- The same callers, ArchitecturalProcess: "EXEC [LoadClientDelinquencyOverrides] clientID" -> the client's stage
+-- overrides, with the template's name and the stage's master order.
+CREATE OR REPLACE FUNCTION LoadClientDelinquencyOverrides(p_ClientID integer)
+RETURNS TABLE (OverrideID integer, StageID integer, ClientID integer, ProcessID integer, Excluded boolean, SendLetter boolean, SendLetterOptional boolean,
+               SendStatement boolean, SendStatementOptional boolean, StatementHold boolean, StatementNote text, IncludeCoupon boolean, OverrideMailMatrix boolean,
+               TemplateID integer, TemplateName varchar, AssessFine boolean, FollowUpDays integer, DisplayOrder integer, MasterDisplayOrder integer,
+               DoNotAcceptPayment boolean, DoNotAllowWebLogin boolean, ShowOnReports boolean, ManualStage boolean, ResaleStatusID integer, AutoClose integer,
+               SendToAllAddressess boolean, CollateStatementsAndLetters boolean, CalculationType integer, AdvanceIf boolean, AdvanceMinimumAmount numeric(19,4),
+               RepeatIf boolean, RepeatMinimumAmount numeric(19,4), NoActionIf boolean, NoActionMinimumAmount numeric(19,4), SendToiColligo boolean,
+               iColligoFirmID integer, DoNotSendViolation boolean, MailingType integer)
+LANGUAGE sql AS $$
+  SELECT o.OverrideID, o.StageID, o.ClientID, o.ProcessID, COALESCE(o.Excluded, false), COALESCE(o.SendLetter, false), COALESCE(o.SendLetterOptional, false),
+         COALESCE(o.SendStatement, false), COALESCE(o.SendStatementOptional, false), COALESCE(o.StatementHold, false), COALESCE(o.StatementNote, ''),
+         COALESCE(o.IncludeCoupon, false), COALESCE(o.OverrideMailMatrix, false), COALESCE(o.TemplateID, 0), COALESCE(t.Name, '')::varchar,
+         COALESCE(o.AssessFine, false), COALESCE(o.FollowUpDays, 0), COALESCE(o.DisplayOrder, 0), COALESCE(s.MasterDisplayOrder, s.DisplayOrder, 0),
+         COALESCE(o.DoNotAcceptPayment, false), COALESCE(o.DoNotAllowWebLogin, false), COALESCE(o.ShowOnReports, false), COALESCE(o.ManualStage, false),
+         COALESCE(o.ResaleStatusID, 0), COALESCE(o.AutoClose, 0), COALESCE(o.SendToAllAddressess, false), COALESCE(o.CollateStatementsAndLetters, false),
+         COALESCE(o.CalculationType, 0), COALESCE(o.AdvanceIf, false), COALESCE(o.AdvanceMinimumAmount, 0), COALESCE(o.RepeatIf, false),
+         COALESCE(o.RepeatMinimumAmount, 0), COALESCE(o.NoActionIf, false), COALESCE(o.NoActionMinimumAmount, 0), COALESCE(o.SendToiColligo, false),
+         COALESCE(o.iColligoFirmID, 0), COALESCE(o.DoNotSendViolation, false), COALESCE(o.MailingType, 0)
+  FROM DelinquencyOverrides o LEFT JOIN DelinquencyStages s ON s.StageID = o.StageID LEFT JOIN Templates t ON t.TemplateID = o.TemplateID
+  WHERE o.ClientID = p_ClientID AND o.StageID IS NOT NULL AND NOT COALESCE(o.IsDeleted, false)
+  ORDER BY o.ProcessID, o.DisplayOrder, o.StageID;
+$$;
+
+-- The same callers: "EXEC [LoadAllClientDelinquencyStageFeeOverrides] clientID" -> the client's fee overrides of every stage.
+CREATE OR REPLACE FUNCTION LoadAllClientDelinquencyStageFeeOverrides(p_ClientID integer)
+RETURNS TABLE (OverrideID integer, ClientID integer, FeeID integer, FeeTypeID integer, FeeTypeName varchar, ProcessID integer, StageID integer, Description varchar,
+               Amount numeric(19,4), OriginalAmount numeric(19,4), Percentage numeric(19,4), PercentageAmount numeric(19,4), Included boolean)
+LANGUAGE sql AS $$
+  SELECT o.OverrideID, o.ClientID, o.FeeID, o.FeeTypeID, ft.FeeTypeName, o.ProcessID, o.StageID, o.Description, o.Amount,
+         COALESCE(f.Amount, o.Amount), o.Percentage, COALESCE(o.PercentageAmount, o.Amount), COALESCE(o.Included, true)
+  FROM DelinquencyStageFeeOverrides o LEFT JOIN DelinquencyFeeTypes ft ON ft.FeeTypeID = o.FeeTypeID LEFT JOIN DelinquencyStageFees f ON f.FeeID = o.FeeID
+  WHERE o.ClientID = p_ClientID AND NOT COALESCE(o.IsDeleted, false) ORDER BY o.StageID, o.OverrideID;
+$$;
+
+-- frmTransactionAccount, frmRentalUnitTransactionAccount, Statements, PrintEngine (coupons): "EXEC [LoadDefaultAutomationBankAccount]
+-- clientID" -> the bank of the client's first active operating bank account, its name as the legal name on the remit block.
+CREATE OR REPLACE FUNCTION LoadDefaultAutomationBankAccount(p_ClientID integer)
+RETURNS TABLE (AccountID integer, LegalName varchar, BankID integer, Name varchar, ShortName varchar, Branch varchar, BranchIdentifier varchar, Office varchar, Contact varchar, Address1 varchar, Address2 varchar, City varchar, State varchar, Zip varchar, Country varchar, Fax varchar, Mobile varchar, RoutingNumber varchar, DepositRoutingNumber varchar, AltDestinationRoutingNumber varchar, Fractional varchar, RemitAddress1 varchar, RemitAddress2 varchar, RemitCity varchar, RemitState varchar, RemitZip varchar, RemitCountry varchar, BankFormatID integer, ACHCompanyIDType integer, CouponSettingID integer, CustomFileID integer, IntegrationPartnerID integer, LockboxType integer, ManualLockboxTaskAgentJobID integer, TaskAgentCredentialId integer, ScanLineType integer, PPOutputType integer, MgmtCoID varchar, ELMENIAMgmtCoAuthKey varchar, CABMOHUname varchar, CABMOHPword varchar, PPBIAPICode varchar, PPBIBEBCompanyID varchar, PPBIPWD varchar, NoPositivePay boolean, RemoveTAcctExtension boolean, UnbalancedACH boolean, UseAdvancedIntegration integer, UseCheckaltIntegration boolean, UseNachaWebHeader boolean)
+LANGUAGE sql AS $$
+  SELECT a.AccountID, b.Name, b.BankID, b.Name, b.ShortName, b.Branch, b.BranchIdentifier, b.Office, b.Contact, b.Address1, b.Address2, b.City, b.State, b.Zip, b.Country, b.Fax, b.Mobile, b.RoutingNumber, b.DepositRoutingNumber, b.AltDestinationRoutingNumber, b.Fractional, b.RemitAddress1, b.RemitAddress2, b.RemitCity, b.RemitState, b.RemitZip, b.RemitCountry, b.BankFormatID, b.ACHCompanyIDType, b.CouponSettingID, b.CustomFileID, b.IntegrationPartnerID, b.LockboxType, b.ManualLockboxTaskAgentJobID, b.TaskAgentCredentialId, b.ScanLineType, b.PPOutputType, b.MgmtCoID, b.ELMENIAMgmtCoAuthKey, b.CABMOHUname, b.CABMOHPword, b.PPBIAPICode, b.PPBIBEBCompanyID, b.PPBIPWD, b.NoPositivePay, b.RemoveTAcctExtension, b.UnbalancedACH, b.UseAdvancedIntegration, b.UseCheckaltIntegration, b.UseNachaWebHeader
+  FROM Accounts a JOIN Banks b ON b.BankID = a.BankID AND NOT COALESCE(b.IsDeleted, false)
+  WHERE a.ClientID = p_ClientID AND a.BankID > 0 AND NOT COALESCE(a.IsDeleted, false) AND NOT COALESCE(a.Inactive, false)
+  ORDER BY COALESCE(a.Reserve, false), a.AccountNumber LIMIT 1;
+$$;
