@@ -902,3 +902,58 @@ LANGUAGE sql AS $$
   WHERE a.ClientID = p_ClientID AND a.BankID > 0 AND NOT COALESCE(a.IsDeleted, false) AND NOT COALESCE(a.Inactive, false)
   ORDER BY COALESCE(a.Reserve, false), a.AccountNumber LIMIT 1;
 $$;
+
+-- ===================================================================== billing entry and preview (bill-ledger)
+
+-- The next date a billing record posts on from a day on: its posting day (the month's last day where the month is
+-- shorter) in every 1, 3, 6, 12 or 4 months from its start month by Frequency (Monthly 0, Quarterly 1, SemiAnnually 2,
+-- Annually 3, Triannually 5), every day for Daily (4); after its last run and up to its end date, else null.
+CREATE OR REPLACE FUNCTION billing_next_posting_date(p_BillingRecordID integer, p_From date)
+RETURNS date LANGUAGE sql AS $$
+  WITH b AS (
+    SELECT br.*, GREATEST(p_From, COALESCE((SELECT max(r.PostingDate)::date + 1 FROM BillingRuns r WHERE r.BillingRecordID = br.BillingRecordID), p_From),
+                          br.StartDate::date) AS FromDate,
+           CASE COALESCE(br.Frequency, 0) WHEN 1 THEN 3 WHEN 2 THEN 6 WHEN 3 THEN 12 WHEN 5 THEN 4 ELSE 1 END AS Step
+    FROM BillingRecords br WHERE br.BillingRecordID = p_BillingRecordID)
+  SELECT CASE WHEN b.Frequency = 4 THEN (CASE WHEN b.FromDate <= COALESCE(b.EndDate::date, 'infinity') THEN b.FromDate END)
+    ELSE (SELECT min(d) FROM (
+            SELECT (m + make_interval(days => LEAST(GREATEST(COALESCE(b.PostingDay, 1), 1),
+                      EXTRACT(day FROM m + interval '1 month' - interval '1 day')::integer) - 1))::date AS d
+            FROM generate_series(date_trunc('month', b.StartDate), date_trunc('month', b.FromDate) + make_interval(months => b.Step),
+                                 make_interval(months => b.Step)) m) x
+          WHERE d >= b.FromDate AND d <= COALESCE(b.EndDate::date, 'infinity')) END
+  FROM b;
+$$;
+
+-- frmBillingPreviewDX: "EXEC [LoadAllEligibleBillingRecords] all, days, today" -> the billing records (not deleted, not ended)
+-- with their next posting date (PostingDate): every one with all = 1, else those posting within the days from today.
+CREATE OR REPLACE FUNCTION LoadAllEligibleBillingRecords(p_All integer, p_Days integer, p_Today timestamp)
+RETURNS TABLE (BillingRecordID integer, ClientID integer, Name varchar, PostingCodeID integer, Description varchar, Amount numeric(19,4),
+               CalcType integer, PostingDay integer, Frequency integer, StartDate timestamp, EndDate timestamp, ACH boolean,
+               CostCenterID integer, BilledItemType integer, RecordNumber integer, AppendFrequency boolean, AssetTypeID integer,
+               TAcctID integer, RegularAssessment boolean, SpecialAssessment boolean, Rounding integer, RentalBRType integer, PostingDate timestamp)
+LANGUAGE sql AS $$
+  SELECT * FROM (
+    SELECT b.BillingRecordID, b.ClientID, b.Name, b.PostingCodeID, b.Description, b.Amount, COALESCE(b.CalcType, 0), COALESCE(b.PostingDay, 1),
+           COALESCE(b.Frequency, 0), b.StartDate, b.EndDate, COALESCE(b.ACH, false), COALESCE(b.CostCenterID, 0), COALESCE(b.BilledItemType, 0),
+           COALESCE(b.RecordNumber, 0), COALESCE(b.AppendFrequency, false), COALESCE(b.AssetTypeID, 0), COALESCE(b.TAcctID, 0),
+           COALESCE(b.RegularAssessment, false), COALESCE(b.SpecialAssessment, false), COALESCE(b.Rounding, 0), COALESCE(b.RentalBRType, 0),
+           billing_next_posting_date(b.BillingRecordID, p_Today::date)::timestamp AS PostingDate
+    FROM BillingRecords b WHERE NOT COALESCE(b.IsDeleted, false) AND COALESCE(b.EndDate, 'infinity') > p_Today::date) x
+  WHERE x.PostingDate IS NOT NULL AND (p_All = 1 OR x.PostingDate <= p_Today::date + COALESCE(p_Days, 0))
+  ORDER BY x.ClientID, x.Name, x.BillingRecordID;
+$$;
+
+-- frmBillingPreviewDX: "LoadPostingCode" (@PostingCodeID) -> the posting code.
+CREATE OR REPLACE FUNCTION LoadPostingCode(p_PostingCodeID integer)
+RETURNS SETOF PostingCodes LANGUAGE sql AS $$
+  SELECT * FROM PostingCodes WHERE PostingCodeID = p_PostingCodeID;
+$$;
+
+-- frmBillingPreviewDX (removing a billing record import): "DeleteImportProcess" (@ImportDefinitionID, @UserID) -> the import
+-- definition is flagged deleted, so the import list leaves it out.
+CREATE OR REPLACE FUNCTION DeleteImportProcess(p_ImportDefinitionID integer, p_UserID integer)
+RETURNS integer LANGUAGE sql AS $$
+  UPDATE ImportDefinitions SET IsDeleted = true, ModifiedBy = p_UserID, LastModified = LOCALTIMESTAMP WHERE ImportDefinitionID = p_ImportDefinitionID;
+  SELECT 0;
+$$;
