@@ -957,3 +957,81 @@ RETURNS integer LANGUAGE sql AS $$
   UPDATE ImportDefinitions SET IsDeleted = true, ModifiedBy = p_UserID, LastModified = LOCALTIMESTAMP WHERE ImportDefinitionID = p_ImportDefinitionID;
   SELECT 0;
 $$;
+
+-- ===================================================================== billing records (bill-ledger)
+
+-- frmBillingRecord (saving a copy of a record): "EXEC [CopyBRException] fromID, toID" -> the exceptions linked to the
+-- record copied from are linked to the new record too.
+CREATE OR REPLACE FUNCTION CopyBRException(p_FromBillingRecordID integer, p_ToBillingRecordID integer)
+RETURNS integer LANGUAGE sql AS $$
+  INSERT INTO ExceptionBRLinks (ExceptionID, BillingRecordID)
+  SELECT l.ExceptionID, p_ToBillingRecordID FROM ExceptionBRLinks l
+  WHERE l.BillingRecordID = p_FromBillingRecordID
+    AND NOT EXISTS (SELECT 1 FROM ExceptionBRLinks x WHERE x.ExceptionID = l.ExceptionID AND x.BillingRecordID = p_ToBillingRecordID);
+  SELECT 0;
+$$;
+
+-- frmBillingRecord: "EXEC LoadBillingRecordItems brID, billedItemType" -> the items the record bills (homes for type 0,
+-- ItemID their UnitID) with the home's group, lot, address and billing values.
+CREATE OR REPLACE FUNCTION LoadBillingRecordItems(p_BillingRecordID integer, p_BilledItemType integer)
+RETURNS TABLE (ItemID integer, GroupName varchar, LotNumber varchar, Address1 varchar, Address2 varchar, UnitNumber varchar,
+               BillableSQFT integer, BillingValue numeric(28,12), RentalAmount numeric(19,4), Processed boolean)
+LANGUAGE sql AS $$
+  SELECT i.UnitID, g.GroupName::varchar, u.LotNumber::varchar, u.Address1::varchar, u.Address2::varchar, u.UnitNumber::varchar,
+         COALESCE(u.BillableSQFT, 0)::integer, COALESCE(u.BillingValue, 0)::numeric(28,12), COALESCE(u.RentalAmount, 0)::numeric(19,4), COALESCE(i.Processed, false)
+  FROM BillingRecordItems i LEFT JOIN Units u ON u.UnitID = i.UnitID AND COALESCE(p_BilledItemType, 0) = 0 LEFT JOIN Groups g ON g.GroupID = u.GroupID
+  WHERE i.BillingRecordID = p_BillingRecordID
+  ORDER BY g.GroupName, u.LotNumber, u.UnitNumber, i.UnitID;
+$$;
+
+-- frmBillingRecord (a rental client's record billed by group): "EXEC [LoadAllRentalGroupsFromClientID] clientID" -> the
+-- client's groups as the items to pick (ItemID the GroupID), with their homes' square feet, billing values and rents.
+CREATE OR REPLACE FUNCTION LoadAllRentalGroupsFromClientID(p_ClientID integer)
+RETURNS TABLE (ItemID integer, GroupName varchar, LotNumber varchar, Address1 varchar, Address2 varchar, UnitNumber varchar,
+               BillableSQFT integer, BillingValue numeric(28,12), RentalAmount numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT g.GroupID, g.GroupName::varchar, ''::varchar, ''::varchar, ''::varchar, g.GroupCode::varchar,
+         COALESCE(sum(u.BillableSQFT), 0)::integer, COALESCE(sum(u.BillingValue), 0)::numeric(28,12), COALESCE(sum(u.RentalAmount), 0)::numeric(19,4)
+  FROM Groups g LEFT JOIN Units u ON u.GroupID = g.GroupID AND NOT COALESCE(u.IsDeleted, false)
+  WHERE g.ClientID = p_ClientID AND NOT COALESCE(g.IsDeleted, false)
+  GROUP BY g.GroupID, g.GroupName, g.GroupCode ORDER BY g.GroupName, g.GroupID;
+$$;
+
+-- frmBillingRecord (billing assets): "EXEC [LoadAssetTypesForClient] primaryType, clientID" -> the asset types of the primary
+-- type that the client has assets of.
+CREATE OR REPLACE FUNCTION LoadAssetTypesForClient(p_AssetPrimaryType integer, p_ClientID integer)
+RETURNS TABLE (ID integer, AssetTypeName varchar, AssetPrimaryType integer)
+LANGUAGE sql AS $$
+  SELECT t.ID, t.AssetTypeName, t.AssetPrimaryType FROM AssetTypes t
+  WHERE t.AssetPrimaryType = p_AssetPrimaryType AND NOT COALESCE(t.IsDeleted, false)
+    AND EXISTS (SELECT 1 FROM Assets a WHERE a.AssetType = t.ID AND a.ClientID = p_ClientID AND NOT COALESCE(a.IsDeleted, false))
+  ORDER BY t.AssetTypeName;
+$$;
+
+-- BillingRecord (a rental owner record): "[LoadRentalGroupBillingRecordItems]" (@ClientID, @StartDate, @EndDate, @BillingRecordID)
+-- -> for each owner account of the client, the homes of its group with the rents charged (charges) and received
+-- (payments) on their accounts between the dates.
+CREATE OR REPLACE FUNCTION LoadRentalGroupBillingRecordItems(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp, p_BillingRecordID integer)
+RETURNS TABLE (ClientID integer, BillingRecordID integer, StartDate timestamp, EndDate timestamp, ParentUnitAccountID integer, UnitID integer,
+               RentsCharged numeric(19,4), RentsReceived numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT p.ClientID, p_BillingRecordID, p_StartDate, p_EndDate, p.UnitAccountID, u.UnitID,
+         COALESCE((SELECT sum(t.Amount) FROM ARTransactions t JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID
+                   WHERE ua.UnitID = u.UnitID AND t.Amount > 0 AND t.PostingDate::date BETWEEN p_StartDate::date AND p_EndDate::date), 0),
+         COALESCE((SELECT sum(t.Amount) FROM ARTransactions t JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID
+                   WHERE ua.UnitID = u.UnitID AND t.Amount < 0 AND t.PostingDate::date BETWEEN p_StartDate::date AND p_EndDate::date), 0)
+  FROM UnitAccounts p JOIN Units u ON u.GroupID = p.GroupID AND NOT COALESCE(u.IsDeleted, false)
+  WHERE p.ClientID = p_ClientID AND p.GroupID > 0 AND NOT COALESCE(p.IsDeleted, false)
+  ORDER BY p.UnitAccountID, u.UnitID;
+$$;
+
+-- BillingRecord (a rental owner record with a fee code): "[LoadRentalMgmtFeeTypesForBilling]" (@ClientID, @SystemRentalFeeTypeID)
+-- -> the client's homes' management fees of that kind (FeeType, Amount, MinimumAmount per UnitID).
+CREATE OR REPLACE FUNCTION LoadRentalMgmtFeeTypesForBilling(p_ClientID integer, p_SystemRentalFeeTypeID integer)
+RETURNS TABLE (RentalFeeID integer, UnitID integer, FeeType integer, Amount numeric(19,4), MinimumAmount numeric(19,4), SystemRentalFeeTypeID integer)
+LANGUAGE sql AS $$
+  SELECT f.RentalFeeID, f.UnitID, COALESCE(f.FeeType, 0), COALESCE(f.Amount, 0), COALESCE(f.MinimumAmount, 0), f.SystemRentalFeeTypeID
+  FROM RentalMgmtFees f JOIN Units u ON u.UnitID = f.UnitID AND u.ClientID = p_ClientID
+  WHERE f.SystemRentalFeeTypeID = p_SystemRentalFeeTypeID AND NOT COALESCE(f.IsDeleted, false)
+  ORDER BY f.UnitID, f.RentalFeeID;
+$$;
