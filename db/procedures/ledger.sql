@@ -1115,3 +1115,90 @@ LANGUAGE sql STABLE AS $$
   GROUP BY a.AccountID, t.AccountTypeID, cat.AcctCategoryID, cat.CategoryName
   ORDER BY a.DisplayOrder, a.AccountNumber
 $$;
+
+-- ===================================================================== journal entries, GL viewer, batches (bill-ledger)
+
+-- frmJournalEntryDX (saving a recurring entry): "EXEC DeletePendingGLActions settingID" -> the setting's dates not yet
+-- posted are taken away before they are written again.
+CREATE OR REPLACE FUNCTION DeletePendingGLActions(p_SettingID integer)
+RETURNS integer LANGUAGE sql AS $$
+  DELETE FROM PendingGLActions WHERE SettingID = p_SettingID AND NOT Processed;
+  SELECT 0;
+$$;
+
+-- frmJournalEntryDX: "EXEC AddPendingGLAction 0, settingID, date" -> a date the recurring entry is to post on.
+CREATE OR REPLACE FUNCTION AddPendingGLAction(p_ActionType integer, p_SettingID integer, p_ActionDate timestamp)
+RETURNS integer LANGUAGE sql AS $$
+  INSERT INTO PendingGLActions (ActionType, SettingID, ActionDate) VALUES (COALESCE(p_ActionType, 0), p_SettingID, p_ActionDate) RETURNING ActionID;
+$$;
+
+-- frmBatchViewer (after reversing a batch): "EXEC CleanUpSameDayReversalApplications" -> applications of payments to
+-- charges where either entry was reversed on the day it was posted are taken back (flagged deleted).
+CREATE OR REPLACE FUNCTION CleanUpSameDayReversalApplications()
+RETURNS integer LANGUAGE sql AS $$
+  UPDATE AppliedPayments ap SET IsDeleted = true, LastModified = LOCALTIMESTAMP
+  WHERE NOT COALESCE(ap.IsDeleted, false)
+    AND EXISTS (SELECT 1 FROM ARTransactions t JOIN ARTransactions r ON r.ARTransactionID = t.ReversalID
+                WHERE t.ARTransactionID IN (ap.ARTransChargeID, ap.ARTransPaymentID) AND COALESCE(t.Reversed, false)
+                  AND r.PostingDate::date = t.PostingDate::date);
+  SELECT 0;
+$$;
+
+-- frmGLViewer: "EXEC GetARCheckInfoFromGLTransactionID glTransactionID" -> the AR entries of the GL transaction with their
+-- check images (DocumentID, 0 where there is none).
+CREATE OR REPLACE FUNCTION GetARCheckInfoFromGLTransactionID(p_GLTransactionID integer)
+RETURNS TABLE (ARTransactionID integer, DocumentID integer)
+LANGUAGE sql AS $$
+  SELECT t.ARTransactionID, COALESCE(l.DocumentID, 0)
+  FROM ARTransactions t LEFT JOIN LinkARTransactionToLockboxDocument l ON l.ARTransactionID = t.ARTransactionID AND l.DocType = 0 AND NOT COALESCE(l.IsDeleted, false)
+  WHERE t.GLTransactionID = p_GLTransactionID ORDER BY t.ARTransactionID;
+$$;
+
+-- GL_Viewer (opening the AP side of a GL line): "EXEC LoadAPTransactionsFromGL glTransactionID" -> the invoices (APType 0)
+-- and payments (APType 1) posted by the GL transaction.
+CREATE OR REPLACE FUNCTION LoadAPTransactionsFromGL(p_GLTransactionID integer)
+RETURNS TABLE (ID integer, APType integer, Number varchar, TransactionDate timestamp, Amount numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT i.InvoiceID, 0, i.InvoiceNumber::varchar, i.InvoiceDate, i.Amount FROM Invoices i
+  WHERE (i.GLTransactionID = p_GLTransactionID OR i.VoidGLTransactionID = p_GLTransactionID) AND NOT COALESCE(i.IsDeleted, false)
+  UNION ALL
+  SELECT p.PaymentID, 1, p.CheckNumber::varchar, p.PaymentDate, p.Amount FROM Payments p
+  WHERE (p.GLTransactionID = p_GLTransactionID OR p.VoidGLTransactionID = p_GLTransactionID) AND NOT COALESCE(p.IsDeleted, false)
+  ORDER BY 2, 1;
+$$;
+
+-- ===================================================================== chart of accounts (bill-ledger)
+
+-- frmMasterChartOfAccounts, frmChartofAccounts (propagating accounts): "EXEC PropagateAccount clientID, accountID, userID" ->
+-- the account is copied into the client's chart unless the client holds an account of that number.
+CREATE OR REPLACE FUNCTION PropagateAccount(p_ClientID integer, p_AccountID integer, p_UserID integer)
+RETURNS integer LANGUAGE sql AS $$
+  INSERT INTO Accounts (ClientID, AccountNumber, AccountName, AccountTypeID, AcctCategoryID, DisplayOrder, Description, Reserve, Inactive, CreatedBy)
+  SELECT p_ClientID, s.AccountNumber, s.AccountName, s.AccountTypeID, s.AcctCategoryID, s.DisplayOrder, s.Description, s.Reserve, s.Inactive, p_UserID
+  FROM Accounts s WHERE s.AccountID = p_AccountID AND s.ClientID <> p_ClientID
+    AND NOT EXISTS (SELECT 1 FROM Accounts t WHERE t.ClientID = p_ClientID AND t.AccountNumber = s.AccountNumber AND NOT t.IsDeleted);
+  SELECT 0;
+$$;
+
+-- ===================================================================== bank reconciliation (bill-ledger)
+
+-- frmPriorReconReports: "EXEC GetReconciliationReports accountID, reportType" -> the saved reports of the kind for the bank
+-- account (its date, kind and HTML).
+CREATE OR REPLACE FUNCTION GetReconciliationReports(p_AccountID integer, p_ReportType integer)
+RETURNS TABLE (ReportID integer, ReportDate timestamp, ReportType integer, RefID integer, HTML varchar)
+LANGUAGE sql AS $$
+  SELECT r.ReportID, r.ReportDate, r.ReportType, r.RefID, r.HTML FROM Reports r
+  WHERE r.RefID = p_AccountID AND r.ReportType = p_ReportType AND NOT COALESCE(r.IsDeleted, false)
+  ORDER BY r.ReportDate DESC, r.ReportID DESC;
+$$;
+
+-- frmReconciliation: "EXEC [LoadReconciliationDepositSlips] accountID" -> the bank account's deposit slips with their total.
+CREATE OR REPLACE FUNCTION LoadReconciliationDepositSlips(p_AccountID integer)
+RETURNS TABLE (DepositID integer, DepositDate timestamp, OpenDate timestamp, Amount numeric(19,4), IsOpen boolean, Description varchar)
+LANGUAGE sql AS $$
+  SELECT d.DepositID, d.DepositDate, COALESCE(d.OpenDate, d.DateCreated, d.DepositDate),
+         COALESCE((SELECT sum(i.Amount) FROM DepositItems i WHERE i.DepositID = d.DepositID AND NOT COALESCE(i.IsDeleted, false)), 0),
+         COALESCE(d.IsOpen, NOT COALESCE(d.IsClosed, false)), ''::varchar
+  FROM Deposits d WHERE COALESCE(d.AccountID, d.BankAccountID) = p_AccountID AND NOT COALESCE(d.IsDeleted, false)
+  ORDER BY d.DepositDate, d.DepositID;
+$$;
