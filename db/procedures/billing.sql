@@ -1035,3 +1035,161 @@ LANGUAGE sql AS $$
   WHERE f.SystemRentalFeeTypeID = p_SystemRentalFeeTypeID AND NOT COALESCE(f.IsDeleted, false)
   ORDER BY f.UnitID, f.RentalFeeID;
 $$;
+
+-- ===================================================================== statements (bill-ledger)
+
+-- frmRunStatements, frmTemplatesCE (the tree): "EXEC LoadChildClients objectType, objectID" -> the clients under a division
+-- (0) or client (1), with how many clients and groups are under each (Children).
+CREATE OR REPLACE FUNCTION LoadChildClients(p_ObjectType integer, p_ObjectID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, DivisionID integer, ParentID integer, ParentType integer, Children integer)
+LANGUAGE sql AS $$
+  SELECT c.ClientID, c.ClientName::varchar, c.DivisionID, c.ParentID, c.ParentType,
+         ((SELECT count(*) FROM Clients x WHERE x.ParentType = 1 AND x.ParentID = c.ClientID AND NOT COALESCE(x.IsDeleted, false))
+          + (SELECT count(*) FROM Groups g WHERE g.ClientID = c.ClientID AND NOT COALESCE(g.IsDeleted, false)))::integer
+  FROM Clients c
+  WHERE NOT COALESCE(c.IsDeleted, false) AND COALESCE(c.ParentType, 0) = p_ObjectType AND COALESCE(c.ParentID, 0) = p_ObjectID
+  ORDER BY c.ClientName;
+$$;
+
+-- frmRunStatements, frmUnitSelection: "EXEC LoadGroups objectType, objectID" -> the groups under a client (1) or group (2),
+-- with how many groups are under each (Children).
+CREATE OR REPLACE FUNCTION LoadGroups(p_ObjectType integer, p_ObjectID integer)
+RETURNS TABLE (GroupID integer, ClientID integer, GroupName varchar, GroupCode varchar, ParentID integer, ParentType integer, Children integer)
+LANGUAGE sql AS $$
+  SELECT g.GroupID, g.ClientID, g.GroupName::varchar, g.GroupCode::varchar, g.ParentID, g.ParentType,
+         (SELECT count(*) FROM Groups x WHERE x.ParentType = 2 AND x.ParentID = g.GroupID AND NOT COALESCE(x.IsDeleted, false))::integer
+  FROM Groups g
+  WHERE NOT COALESCE(g.IsDeleted, false) AND COALESCE(g.ParentType, 0) = p_ObjectType AND COALESCE(g.ParentID, 0) = p_ObjectID
+  ORDER BY g.GroupName;
+$$;
+
+-- Statements (a kept delinquency statement): "LoadDelinquencyStatements" (@RefID, @RefType) -> the statements kept for it.
+CREATE OR REPLACE FUNCTION LoadDelinquencyStatements(p_RefID integer, p_RefType integer)
+RETURNS TABLE (StatementID integer, StatementDate timestamp)
+LANGUAGE sql AS $$
+  SELECT s.StatementID, s.StatementDate FROM Statements s WHERE s.RefID = p_RefID AND s.RefType = p_RefType ORDER BY s.StatementDate DESC, s.StatementID DESC;
+$$;
+
+-- frmRunStatements: "EXEC [GetACHUnitPaymentPlansByClient] clientID" -> the active automatic payment plans of the client's accounts.
+CREATE OR REPLACE FUNCTION GetACHUnitPaymentPlansByClient(p_ClientID integer)
+RETURNS TABLE (ACHPaymentPlanID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, IsManual boolean, ManualAmount numeric(19,4),
+               StartDate timestamp, EndDate timestamp)
+LANGUAGE sql AS $$
+  SELECT p.ACHPaymentPlanID, p.UnitAccountID, p.TAcctID, p.PostingCodeID, COALESCE(p.IsManual, false), COALESCE(p.ManualAmount, 0), p.StartDate, p.EndDate
+  FROM ACHPaymentPlans p JOIN UnitAccounts ua ON ua.UnitAccountID = p.UnitAccountID
+  WHERE ua.ClientID = p_ClientID AND COALESCE(p.IsActive, true) AND NOT COALESCE(p.IsDeleted, false)
+  ORDER BY p.UnitAccountID, p.ACHPaymentPlanID;
+$$;
+
+-- Statements: "EXEC [GetACHUnitPaymentPlansByUnitAccountID] unitAccountID" -> the account's active automatic payment plans.
+CREATE OR REPLACE FUNCTION GetACHUnitPaymentPlansByUnitAccountID(p_UnitAccountID integer)
+RETURNS TABLE (ACHPaymentPlanID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, IsManual boolean, ManualAmount numeric(19,4),
+               StartDate timestamp, EndDate timestamp)
+LANGUAGE sql AS $$
+  SELECT p.ACHPaymentPlanID, p.UnitAccountID, p.TAcctID, p.PostingCodeID, COALESCE(p.IsManual, false), COALESCE(p.ManualAmount, 0), p.StartDate, p.EndDate
+  FROM ACHPaymentPlans p
+  WHERE p.UnitAccountID = p_UnitAccountID AND COALESCE(p.IsActive, true) AND NOT COALESCE(p.IsDeleted, false)
+  ORDER BY p.ACHPaymentPlanID;
+$$;
+
+-- frmRunStatements (detailed formats): "EXEC [GetStatementARTransactionBalancesByClient] clientID, endDate" -> the client's
+-- accounts' entries up to the date that are still open (the amount not applied), by posting code.
+CREATE OR REPLACE FUNCTION GetStatementARTransactionBalancesByClient(p_ClientID integer, p_EndDate timestamp)
+RETURNS TABLE (ARTransactionID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, PostingDate timestamp, Description varchar,
+               Amount numeric(19,4), OpenAmount numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT x.* FROM (
+    SELECT t.ARTransactionID, t.UnitAccountID, t.TAcctID, t.PostingCodeID, t.PostingDate, t.Description, t.Amount,
+           (t.Amount - sign(t.Amount) * COALESCE((SELECT sum(ap.Amount) FROM AppliedPayments ap
+                                                  WHERE (ap.ARTransChargeID = t.ARTransactionID OR ap.ARTransPaymentID = t.ARTransactionID)
+                                                    AND NOT COALESCE(ap.IsDeleted, false) AND NOT COALESCE(ap.Reversed, false)), 0))::numeric(19,4) AS OpenAmount
+    FROM ARTransactions t
+    WHERE t.ClientID = p_ClientID AND t.PostingDate <= p_EndDate AND NOT COALESCE(t.Reversed, false) AND NOT COALESCE(t.IsDeleted, false)) x
+  WHERE x.OpenAmount <> 0
+  ORDER BY x.UnitAccountID, x.PostingDate, x.ARTransactionID;
+$$;
+
+-- The statement lines of accounts for a period: for each transaction account, its balance brought forward to the
+-- period's start (SortOrder 0, 'Previous Balance') and the entries in the period (SortOrder 1). With p_LastZero the
+-- period starts at the last day before its start on which the account's balance stood at zero.
+CREATE OR REPLACE FUNCTION billing_statement_lines(p_ClientID integer, p_UnitAccountID integer, p_PrevDate timestamp, p_CurDate timestamp, p_LastZero boolean)
+RETURNS TABLE (UnitAccountID integer, TAcctID integer, TAcctName varchar, "Date" timestamp, Description varchar, Amount numeric(19,4),
+               OpenAmount numeric(19,4), SortOrder integer, DateCreated timestamp, ARTransactionID integer, PostingCodeID integer)
+LANGUAGE sql AS $$
+  WITH t AS (
+    SELECT a.*, sum(a.Amount) OVER (PARTITION BY a.UnitAccountID ORDER BY a.PostingDate, a.ARTransactionID) AS Running
+    FROM ARTransactions a JOIN UnitAccounts ua ON ua.UnitAccountID = a.UnitAccountID
+    WHERE (p_UnitAccountID IS NULL OR a.UnitAccountID = p_UnitAccountID) AND (p_ClientID IS NULL OR ua.ClientID = p_ClientID)
+      AND NOT COALESCE(a.IsDeleted, false) AND a.PostingDate <= p_CurDate),
+  s AS (
+    SELECT ua.UnitAccountID,
+           CASE WHEN COALESCE(p_LastZero, false)
+                THEN COALESCE((SELECT max(t.PostingDate) FROM t WHERE t.UnitAccountID = ua.UnitAccountID AND t.Running = 0 AND t.PostingDate <= p_PrevDate), p_PrevDate)
+                ELSE p_PrevDate END AS StartDate
+    FROM UnitAccounts ua WHERE ua.UnitAccountID IN (SELECT DISTINCT t.UnitAccountID FROM t))
+  SELECT s.UnitAccountID, t.TAcctID, ta.TAcctName, max(s.StartDate), 'Previous Balance'::varchar, sum(t.Amount)::numeric(19,4), sum(t.Amount)::numeric(19,4),
+         0, max(s.StartDate), 0, 0
+  FROM s JOIN t ON t.UnitAccountID = s.UnitAccountID AND t.PostingDate <= s.StartDate LEFT JOIN TransactionAccounts ta ON ta.TAcctID = t.TAcctID
+  GROUP BY s.UnitAccountID, t.TAcctID, ta.TAcctName
+  UNION ALL
+  SELECT t.UnitAccountID, t.TAcctID, ta.TAcctName, t.PostingDate, t.Description, t.Amount,
+         (t.Amount - sign(t.Amount) * COALESCE((SELECT sum(ap.Amount) FROM AppliedPayments ap
+                                                WHERE (ap.ARTransChargeID = t.ARTransactionID OR ap.ARTransPaymentID = t.ARTransactionID)
+                                                  AND NOT COALESCE(ap.IsDeleted, false) AND NOT COALESCE(ap.Reversed, false)), 0))::numeric(19,4),
+         1, t.PostingDate, t.ARTransactionID, t.PostingCodeID
+  FROM s JOIN t ON t.UnitAccountID = s.UnitAccountID AND t.PostingDate > s.StartDate LEFT JOIN TransactionAccounts ta ON ta.TAcctID = t.TAcctID
+  ORDER BY 1, 2, 8, 4, 10;
+$$;
+
+-- Statements: "EXEC [GetPeriodStatementData] unitAccountID, prevDate, curDate, useLastZeroBalanceDate" -> the account's lines.
+CREATE OR REPLACE FUNCTION GetPeriodStatementData(p_UnitAccountID integer, p_PrevDate timestamp, p_CurDate timestamp, p_UseLastZeroBalanceDate boolean)
+RETURNS TABLE (UnitAccountID integer, TAcctID integer, TAcctName varchar, "Date" timestamp, Description varchar, Amount numeric(19,4),
+               OpenAmount numeric(19,4), SortOrder integer, DateCreated timestamp, ARTransactionID integer, PostingCodeID integer)
+LANGUAGE sql AS $$ SELECT * FROM billing_statement_lines(NULL, p_UnitAccountID, p_PrevDate, p_CurDate, p_UseLastZeroBalanceDate) $$;
+
+-- StatementDataLoader: "EXEC GetPeriodStatementDataByClient clientID, start, end" -> every account's lines of the client.
+CREATE OR REPLACE FUNCTION GetPeriodStatementDataByClient(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp)
+RETURNS TABLE (UnitAccountID integer, TAcctID integer, TAcctName varchar, "Date" timestamp, Description varchar, Amount numeric(19,4),
+               OpenAmount numeric(19,4), SortOrder integer, DateCreated timestamp, ARTransactionID integer, PostingCodeID integer)
+LANGUAGE sql AS $$ SELECT * FROM billing_statement_lines(p_ClientID, NULL, p_StartDate, p_EndDate, false) $$;
+
+-- frmRunStatements: "EXEC [LoadUnitAccountsForStatementsFromClientByBank] clientID, bankID, 1, includeCurrent, includePrior" ->
+-- the client's accounts (current owners, and prior owners with includePrior) with owner, home and balance, when the client
+-- banks at the bank.
+CREATE OR REPLACE FUNCTION billing_statement_accounts(p_ClientID integer, p_BankID integer, p_IncludeCurrent boolean, p_IncludePrior boolean)
+RETURNS TABLE (UnitAccountID integer, ClientID integer, AccountNumber varchar, DisplayName varchar, LotNumber varchar, UnitNumber varchar,
+               UnitAddress1 varchar, UnitCity varchar, UnitState varchar, UnitZipCode varchar, IsCurrent boolean, Balance numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT ua.UnitAccountID, ua.ClientID, ua.AccountNumber::varchar,
+         (SELECT c.DisplayName::varchar FROM LinkContactToUnitAccount l JOIN Contacts c ON c.ContactID = l.ContactID
+          WHERE l.UnitAccountID = ua.UnitAccountID AND NOT COALESCE(l.IsDeleted, false) ORDER BY l.IsPrimary DESC, c.ContactID LIMIT 1),
+         u.LotNumber::varchar, u.UnitNumber::varchar, u.Address1::varchar, u.City::varchar, u.State::varchar, u.ZipCode::varchar,
+         COALESCE(ua.IsCurrent, true),
+         COALESCE((SELECT sum(t.Amount) FROM ARTransactions t WHERE t.UnitAccountID = ua.UnitAccountID AND NOT COALESCE(t.IsDeleted, false)), 0)::numeric(19,4)
+  FROM UnitAccounts ua LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  WHERE ua.ClientID = p_ClientID AND NOT COALESCE(ua.IsDeleted, false)
+    AND ((COALESCE(ua.IsCurrent, true) AND COALESCE(p_IncludeCurrent, true)) OR (NOT COALESCE(ua.IsCurrent, true) AND COALESCE(p_IncludePrior, false)))
+    AND EXISTS (SELECT 1 FROM Accounts a WHERE a.ClientID = p_ClientID AND a.BankID = p_BankID AND NOT COALESCE(a.IsDeleted, false))
+  ORDER BY ua.AccountNumber;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadUnitAccountsForStatementsFromClientByBank(p_ClientID integer, p_BankID integer, p_One integer,
+                                                                         p_IncludeCurrent boolean, p_IncludePrior boolean)
+RETURNS TABLE (UnitAccountID integer, ClientID integer, AccountNumber varchar, DisplayName varchar, LotNumber varchar, UnitNumber varchar,
+               UnitAddress1 varchar, UnitCity varchar, UnitState varchar, UnitZipCode varchar, IsCurrent boolean, Balance numeric(19,4))
+LANGUAGE sql AS $$ SELECT * FROM billing_statement_accounts(p_ClientID, p_BankID, p_IncludeCurrent, p_IncludePrior) $$;
+
+-- frmRunStatements (limited to balances): the same, with (max, min, endDate): the accounts whose balance at the end date
+-- lies between the minimum and the maximum.
+CREATE OR REPLACE FUNCTION LoadUnitAccountsForStatementsFromClientByBankLimit(p_ClientID integer, p_BankID integer, p_One integer,
+    p_IncludeCurrent boolean, p_IncludePrior boolean, p_Max numeric, p_Min numeric, p_EndDate timestamp)
+RETURNS TABLE (UnitAccountID integer, ClientID integer, AccountNumber varchar, DisplayName varchar, LotNumber varchar, UnitNumber varchar,
+               UnitAddress1 varchar, UnitCity varchar, UnitState varchar, UnitZipCode varchar, IsCurrent boolean, Balance numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT a.UnitAccountID, a.ClientID, a.AccountNumber, a.DisplayName, a.LotNumber, a.UnitNumber, a.UnitAddress1, a.UnitCity, a.UnitState, a.UnitZipCode,
+         a.IsCurrent, b.Balance
+  FROM billing_statement_accounts(p_ClientID, p_BankID, p_IncludeCurrent, p_IncludePrior) a
+  CROSS JOIN LATERAL (SELECT COALESCE(sum(t.Amount), 0)::numeric(19,4) AS Balance FROM ARTransactions t
+                      WHERE t.UnitAccountID = a.UnitAccountID AND t.PostingDate <= p_EndDate AND NOT COALESCE(t.IsDeleted, false)) b
+  WHERE b.Balance BETWEEN p_Min AND p_Max;
+$$;
