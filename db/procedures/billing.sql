@@ -1193,3 +1193,35 @@ LANGUAGE sql AS $$
                       WHERE t.UnitAccountID = a.UnitAccountID AND t.PostingDate <= p_EndDate AND NOT COALESCE(t.IsDeleted, false)) b
   WHERE b.Balance BETWEEN p_Min AND p_Max;
 $$;
+
+-- ===================================================================== coupons (bill-ledger)
+
+-- frmRunCoupons, OutputQueuedCoupons: "EXEC [GetCouponEligibleClients] userID" -> the active clients with coupon settings, with
+-- those settings and their statement day and late fee.
+CREATE OR REPLACE FUNCTION GetCouponEligibleClients(p_UserID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, ClientCouponTypeID integer, ClientCouponCode varchar, ClientVendorCode varchar,
+               ClientCouponMailCode integer, BACClientCode varchar, BACClientSuffix varchar, BACIncludeTransAccount boolean, Message1 varchar,
+               Message2 varchar, StatementDay integer, StatementLateDays integer, StatementLateFee numeric(19,4), StatementLateFeeType integer,
+               StatementLateFeePercentage numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT c.ClientID, c.ClientName::varchar, COALESCE(s.ClientCouponTypeID, 0), s.ClientCouponCode, s.ClientVendorCode, COALESCE(s.ClientCouponMailCode, 0),
+         s.BACClientCode, s.BACClientSuffix, COALESCE(s.BACIncludeTransAccount, false), s.Message1, s.Message2, COALESCE(c.StatementDay, 1),
+         COALESCE(c.StatementLateDays, 0), COALESCE(c.StatementLateFee, 0), COALESCE(c.StatementLateFeeType, 0), COALESCE(c.StatementLateFeePercentage, 0)
+  FROM Clients c JOIN LATERAL (SELECT * FROM ClientCouponSettings x WHERE x.ClientID = c.ClientID AND NOT COALESCE(x.IsDeleted, false)
+                               ORDER BY x.ID DESC LIMIT 1) s ON true
+  WHERE NOT COALESCE(c.IsDeleted, false) AND NOT COALESCE(c.InActive, false)
+  ORDER BY c.ClientName;
+$$;
+
+-- frmRunCoupons: "EXEC [GetCouponEligibleBillingRecords]" -> the billing records not ended and not drafted by ACH, that
+-- coupon books are printed for, with the client's statement late days.
+CREATE OR REPLACE FUNCTION GetCouponEligibleBillingRecords()
+RETURNS TABLE (BillingRecordID integer, ClientID integer, Name varchar, Description varchar, Amount numeric(19,4), Frequency integer, PostingDay integer,
+               StartDate timestamp, EndDate timestamp, TAcctID integer, CalcType integer, StatementLateDays integer)
+LANGUAGE sql AS $$
+  SELECT b.BillingRecordID, b.ClientID, b.Name, COALESCE(NULLIF(b.Description, ''), b.Name)::varchar, b.Amount, COALESCE(b.Frequency, 0),
+         COALESCE(b.PostingDay, 1), b.StartDate, b.EndDate, COALESCE(b.TAcctID, 0), COALESCE(b.CalcType, 0), COALESCE(c.StatementLateDays, 0)
+  FROM BillingRecords b JOIN Clients c ON c.ClientID = b.ClientID
+  WHERE NOT COALESCE(b.IsDeleted, false) AND NOT COALESCE(b.ACH, false) AND COALESCE(b.EndDate, 'infinity') >= LOCALTIMESTAMP::date
+  ORDER BY b.ClientID, b.StartDate, b.BillingRecordID;
+$$;
