@@ -1225,3 +1225,16 @@ LANGUAGE sql AS $$
   WHERE NOT COALESCE(b.IsDeleted, false) AND NOT COALESCE(b.ACH, false) AND COALESCE(b.EndDate, 'infinity') >= LOCALTIMESTAMP::date
   ORDER BY b.ClientID, b.StartDate, b.BillingRecordID;
 $$;
+
+-- ===================================================================== accounting requests (bill-ledger)
+
+-- frmUnitAccountingRequest: "[CreateRefundReversalNotificationLink]" (@ARTransactionID, @EmployeeID, @Type) -> the employee is
+-- linked to the entry to be told when its refund or reversal (of the request's type) is made.
+CREATE OR REPLACE FUNCTION CreateRefundReversalNotificationLink(p_ARTransactionID integer, p_EmployeeID integer, p_Type integer)
+RETURNS integer LANGUAGE sql AS $$
+  INSERT INTO RefundReversalNotificationLinks (ARTransactionID, EmployeeID, Type)
+  SELECT p_ARTransactionID, p_EmployeeID, COALESCE(p_Type, 0)
+  WHERE NOT EXISTS (SELECT 1 FROM RefundReversalNotificationLinks l
+                    WHERE l.ARTransactionID = p_ARTransactionID AND l.EmployeeID = p_EmployeeID AND l.Type = COALESCE(p_Type, 0));
+  SELECT 0;
+$$;

@@ -1202,3 +1202,88 @@ LANGUAGE sql AS $$
   FROM Deposits d WHERE COALESCE(d.AccountID, d.BankAccountID) = p_AccountID AND NOT COALESCE(d.IsDeleted, false)
   ORDER BY d.DepositDate, d.DepositID;
 $$;
+
+-- ===================================================================== banking (bill-ledger)
+
+-- frmBankManagement (pre-notes and NACHA files): "EXEC GetACHClientsPerBank bankID" -> the clients with active recurring
+-- automatic payment plans drafted through the bank, with their EIN, ACH company ID, bank account number and plan count.
+CREATE OR REPLACE FUNCTION GetACHClientsPerBank(p_BankID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, EIN varchar, ACHDescription varchar, ACHCompanyID varchar, BankAccountNumber varchar,
+               FromWeb boolean, ACHCount integer)
+LANGUAGE sql AS $$
+  SELECT p.ClientID, p.ClientName, p.EIN, p.ACHDescription, p.ACHCompanyID,
+         (SELECT a.BankAccountNumber::varchar FROM Accounts a WHERE a.ClientID = p.ClientID AND a.BankID = p_BankID AND NOT COALESCE(a.IsDeleted, false)
+          ORDER BY COALESCE(a.ACHAccount, false) DESC, a.AccountID LIMIT 1),
+         COALESCE(p.FromWeb, false), count(*)::integer
+  FROM ach_plans(p_BankID, NULL, 0) p
+  GROUP BY p.ClientID, p.ClientName, p.EIN, p.ACHDescription, p.ACHCompanyID, COALESCE(p.FromWeb, false)
+  ORDER BY p.ClientID, COALESCE(p.FromWeb, false);
+$$;
+
+-- frmBankManagement (the bank's lockbox checks from its service): "FindAndUpdateQUAVENOLockboxCheckID" (@AccountNumber, @Amount,
+-- @PostingDate, @QUAVENOLockboxCheckID, @Updated out) -> the account's payment of that amount posted that day, not yet linked
+-- to a check, is linked to the check; Updated says whether one was.
+CREATE OR REPLACE FUNCTION FindAndUpdateQUAVENOLockboxCheckID(p_AccountNumber varchar, p_Amount numeric, p_PostingDate timestamp,
+                                                              p_QUAVENOLockboxCheckID integer, OUT Updated boolean)
+LANGUAGE plpgsql AS $$
+DECLARE v_ID integer;
+BEGIN
+  SELECT t.ARTransactionID INTO v_ID FROM ARTransactions t JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID
+  WHERE ua.AccountNumber = p_AccountNumber AND t.Amount = p_Amount AND t.PostingDate::date = p_PostingDate::date
+    AND COALESCE(t.LockboxRecordID, 0) = 0 AND NOT COALESCE(t.Reversed, false) AND NOT COALESCE(t.IsDeleted, false)
+  ORDER BY t.ARTransactionID LIMIT 1;
+  IF v_ID IS NOT NULL THEN
+    UPDATE ARTransactions SET LockboxRecordID = p_QUAVENOLockboxCheckID WHERE ARTransactionID = v_ID;
+  END IF;
+  Updated := v_ID IS NOT NULL;
+END $$;
+
+-- frmBankManagement (account ID report): "EXEC [MP_GetCSIReportData] bankID" -> the bank accounts held at the bank, by client.
+CREATE OR REPLACE FUNCTION MP_GetCSIReportData(p_BankID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, AccountID integer, AccountNumber varchar, AccountName varchar, BankAccountNumber varchar)
+LANGUAGE sql AS $$
+  SELECT c.ClientID, c.ClientName::varchar, a.AccountID, a.AccountNumber::varchar, a.AccountName::varchar, a.BankAccountNumber::varchar
+  FROM Accounts a JOIN Clients c ON c.ClientID = a.ClientID AND NOT COALESCE(c.IsDeleted, false)
+  WHERE a.BankID = p_BankID AND NOT COALESCE(a.IsDeleted, false)
+  ORDER BY c.ClientName, a.AccountNumber;
+$$;
+
+-- frmChangeCorpClientAccountingInfo: "EXEC GetSigCount checkSettingID" (scalar; 0: the default setting) -> how many signatures
+-- the check setting prints.
+CREATE OR REPLACE FUNCTION GetSigCount(p_CheckSettingID integer)
+RETURNS integer LANGUAGE sql AS $$
+  SELECT COALESCE((SELECT (CASE WHEN COALESCE(s.UpperSig, false) OR COALESCE(s.UpperSigLine, false) THEN 1 ELSE 0 END
+                           + CASE WHEN COALESCE(s.LowerSig, false) OR COALESCE(s.LowerSigLine, false) THEN 1 ELSE 0 END)
+                   FROM CheckSettings s
+                   WHERE NOT COALESCE(s.IsDeleted, false) AND (s.CheckSettingID = p_CheckSettingID OR (COALESCE(p_CheckSettingID, 0) = 0 AND COALESCE(s.IsDefault, false)))
+                   ORDER BY s.CheckSettingID LIMIT 1), 0);
+$$;
+
+-- ===================================================================== transferring entries between transaction accounts (bill-ledger)
+
+-- frmTransferTransactions: "EXEC [LoadDelinquentARTransactions] arTransactionID" -> the other entries of the entry's delinquency.
+CREATE OR REPLACE FUNCTION LoadDelinquentARTransactions(p_ARTransactionID integer)
+RETURNS TABLE (ARTransactionID integer, DelinquencyID integer, Amount numeric(19,4), PostingDate timestamp)
+LANGUAGE sql AS $$
+  SELECT t.ARTransactionID, t.DelinquencyID, t.Amount, t.PostingDate FROM ARTransactions t
+  JOIN ARTransactions s ON s.ARTransactionID = p_ARTransactionID AND s.DelinquencyID > 0
+  WHERE t.DelinquencyID = s.DelinquencyID AND t.UnitAccountID = s.UnitAccountID AND NOT COALESCE(t.IsDeleted, false)
+  ORDER BY t.ARTransactionID;
+$$;
+
+-- frmTransferTransactions: "[TransferARTransactionTAcct]" (@ArtID, @TAcctID, @UserID) -> the entry moves to the transaction account.
+CREATE OR REPLACE FUNCTION TransferARTransactionTAcct(p_ARTransactionID integer, p_TAcctID integer, p_UserID integer)
+RETURNS integer LANGUAGE sql AS $$
+  UPDATE ARTransactions SET TAcctID = p_TAcctID, ModifiedBy = p_UserID, LastModified = LOCALTIMESTAMP WHERE ARTransactionID = p_ARTransactionID;
+  SELECT 0;
+$$;
+
+-- ===================================================================== corporate accounting (bill-ledger)
+
+-- frmBillingItem: "[LoadTimeTypes]" -> the kinds of time billed, with their rates.
+CREATE OR REPLACE FUNCTION LoadTimeTypes()
+RETURNS TABLE (TimeTypeID integer, Name varchar, Rate numeric(19,4), Billable boolean, Description varchar)
+LANGUAGE sql AS $$
+  SELECT t.TimeTypeID, t.Name, COALESCE(t.Rate, 0), COALESCE(t.Billable, false), t.Description FROM TimeTypes t
+  WHERE NOT COALESCE(t.IsDeleted, false) ORDER BY t.Name;
+$$;

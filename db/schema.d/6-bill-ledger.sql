@@ -9,3 +9,13 @@ CREATE TABLE IF NOT EXISTS PendingGLActions (
   ActionDate timestamp NOT NULL,
   Processed boolean NOT NULL DEFAULT false
 );
+
+-- frmUnitAccountingRequest (a refund or reversal request answered): the employee to be told of the entry's
+-- refund or reversal, by request type.
+CREATE TABLE IF NOT EXISTS RefundReversalNotificationLinks (
+  LinkID serial PRIMARY KEY,
+  ARTransactionID integer NOT NULL,
+  EmployeeID integer NOT NULL,
+  Type integer NOT NULL DEFAULT 0,
+  DateCreated timestamp NOT NULL DEFAULT LOCALTIMESTAMP
+);
