@@ -1287,3 +1287,88 @@ LANGUAGE sql AS $$
   SELECT t.TimeTypeID, t.Name, COALESCE(t.Rate, 0), COALESCE(t.Billable, false), t.Description FROM TimeTypes t
   WHERE NOT COALESCE(t.IsDeleted, false) ORDER BY t.Name;
 $$;
+
+-- frmMCBBillingRecord: "EXEC [MCB_LoadClientMCBLinks] billingRecordID" -> the clients the corporate billing record bills: those
+-- with a live billing item of its billing type.
+CREATE OR REPLACE FUNCTION MCB_LoadClientMCBLinks(p_BillingRecordID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar)
+LANGUAGE sql AS $$
+  SELECT c.ClientID, c.ClientName::varchar FROM Clients c
+  WHERE NOT COALESCE(c.IsDeleted, false)
+    AND EXISTS (SELECT 1 FROM MCBBillingRecords r JOIN MCBBillingItems i ON i.BillingTypeID = r.BillingTypeID AND NOT COALESCE(i.IsDeleted, false)
+                WHERE r.BillingRecordID = p_BillingRecordID AND i.ClientID = c.ClientID)
+  ORDER BY c.ClientName;
+$$;
+
+-- frmMCBTransactionAccount, the corporate accounting client dashboard: "EXEC [MCB_LoadUnitTransactionAccountSummary] clientID" ->
+-- the corporate transaction accounts linked to the client with the client's balance in each (the management company's AR
+-- entries for a client stand under the account -ClientID).
+CREATE OR REPLACE FUNCTION MCB_LoadUnitTransactionAccountSummary(p_ClientID integer)
+RETURNS TABLE (TAcctID integer, TAcctName varchar, IsDefault boolean, Balance numeric(19,4), HasException boolean)
+LANGUAGE sql AS $$
+  SELECT t.TAcctID, t.TAcctName::varchar, COALESCE(l.IsDefault, false),
+         COALESCE((SELECT sum(a.Amount) FROM ARTransactions a WHERE a.UnitAccountID = -p_ClientID AND a.TAcctID = t.TAcctID
+                   AND NOT COALESCE(a.IsDeleted, false)), 0)::numeric(19,4),
+         false
+  FROM TransactionAccounts t JOIN LinkClientToTransactionAccount l ON l.TAcctID = t.TAcctID AND l.ClientID = p_ClientID AND NOT COALESCE(l.IsDeleted, false)
+  WHERE COALESCE(t.IsCorpAcctTA, false) AND NOT COALESCE(t.IsDeleted, false)
+  ORDER BY COALESCE(l.IsDefault, false) DESC, t.TAcctName;
+$$;
+
+-- frmMCBTransactionAccount: "EXEC [MCB_LoadClientTransactionAccountDetails] clientID, tacctID" -> the management company's AR
+-- entries for the client in the account, each with its posting code and the invoice (RefundInvoiceID) and payment of it.
+CREATE OR REPLACE FUNCTION MCB_LoadClientTransactionAccountDetails(p_ClientID integer, p_TAcctID integer)
+RETURNS TABLE (ARTransactionID integer, PostingDate timestamp, PostingCodeID integer, Amount numeric(19,4), Description varchar,
+               UnitAccountID integer, TAcctID integer, ClientID integer, GLTransactionID integer, PaymentType integer, RefNumber varchar,
+               Source integer, BatchID integer, SplitLinkID integer, Reversed boolean, ReversalID integer, ChangedID integer,
+               ShowReversal boolean, Refund boolean, RefundInvoiceID integer, ARBasis integer, ACH boolean, ACHDefID integer,
+               InterestApplied boolean, IsInterest boolean, SupportingText text, CCID integer, InDispute boolean, DelinquencyID integer,
+               AppliedAmount numeric(19,4), PartialCreditReversal boolean, PartialReversalID integer, PartiallyReversed boolean,
+               LockboxRecordID integer, QUAVENOLockboxType integer, PostingCode varchar, PostingCodeType integer, DateCreated timestamp,
+               InvoiceNumber varchar, InvoiceDateCreated timestamp, IsInvoiceRefund boolean, IsInvoiceVoided boolean, InvoicePaymentType integer,
+               PaymentID integer, CheckNumber varchar, IsPaymentVoided boolean)
+LANGUAGE sql AS $$
+  SELECT d.ARTransactionID, d.PostingDate, d.PostingCodeID, d.Amount, d.Description, d.UnitAccountID, d.TAcctID, d.ClientID, d.GLTransactionID,
+         d.PaymentType, d.RefNumber, d.Source, d.BatchID, d.SplitLinkID, d.Reversed, d.ReversalID, d.ChangedID, d.ShowReversal, d.Refund,
+         d.RefundInvoiceID, d.ARBasis, d.ACH, d.ACHDefID, d.InterestApplied, d.IsInterest, d.SupportingText, d.CCID, d.InDispute, d.DelinquencyID,
+         d.AppliedAmount, d.PartialCreditReversal, d.PartialReversalID, d.PartiallyReversed, d.LockboxRecordID, d.QUAVENOLockboxType,
+         pc.PostingCode::varchar, COALESCE(pc.Type, 0), COALESCE(a.DateCreated, d.PostingDate),
+         i.InvoiceNumber::varchar, COALESCE(i.DateCreated, i.InvoiceDate), COALESCE(i.Refund, false), COALESCE(i.Voided, false), COALESCE(i.PaymentTypeID, 0),
+         p.PaymentID, p.CheckNumber::varchar, COALESCE(p.Voided, false)
+  FROM LoadUnitTransactionAccountDetails(-p_ClientID, p_TAcctID) d
+  JOIN ARTransactions a ON a.ARTransactionID = d.ARTransactionID
+  LEFT JOIN PostingCodes pc ON pc.PostingCodeID = d.PostingCodeID
+  LEFT JOIN Invoices i ON i.InvoiceID = d.RefundInvoiceID AND d.RefundInvoiceID > 0
+  LEFT JOIN LATERAL (SELECT y.* FROM LinkInvoiceToPayment lp JOIN Payments y ON y.PaymentID = lp.PaymentID
+                     WHERE lp.InvoiceID = i.InvoiceID AND NOT COALESCE(lp.IsDeleted, false) ORDER BY y.PaymentID DESC LIMIT 1) p ON true
+  ORDER BY d.PostingDate, d.ARTransactionID;
+$$;
+
+-- ReportDataGen.GetDelinquencyCounts: per client, its current owner accounts and how many of them are in an open delinquency.
+CREATE OR REPLACE FUNCTION MCB_RPT_GetDelinquencyCounts()
+RETURNS TABLE (ClientID integer, ClientName varchar, CurrentOwnerCount integer, CurrentOwnersInDelinquencyCount integer)
+LANGUAGE sql AS $$
+  SELECT c.ClientID, c.ClientName::varchar,
+         count(ua.UnitAccountID)::integer,
+         count(ua.UnitAccountID) FILTER (WHERE EXISTS (SELECT 1 FROM Delinquencies d WHERE d.UnitAccountID = ua.UnitAccountID
+                                                       AND COALESCE(d.Closed, 0) = 0 AND NOT COALESCE(d.IsDeleted, false)))::integer
+  FROM Clients c LEFT JOIN UnitAccounts ua ON ua.ClientID = c.ClientID AND COALESCE(ua.IsCurrent, true) AND NOT COALESCE(ua.IsDeleted, false)
+  WHERE NOT COALESCE(c.IsDeleted, false)
+  GROUP BY c.ClientID, c.ClientName ORDER BY c.ClientName;
+$$;
+
+-- ReportDataGen.GetVendorCounts: per client, the pass-through (vendor) fees billed to it (invoice lines of billing runs under
+-- billing records of a pass-through billing type, 1) on invoices dated in the range.
+CREATE OR REPLACE FUNCTION MCB_RPT_LoadVendorFeeData(p_StartDate timestamp, p_EndDate timestamp)
+RETURNS TABLE (ClientID integer, ClientName varchar, AmountCharged numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT c.ClientID, c.ClientName::varchar, sum(li.Amount)::numeric(19,4)
+  FROM MCBARTLineItemLinks l
+  JOIN InvoiceLineItems li ON li.LineItemID = l.LineItemID
+  JOIN Invoices i ON i.InvoiceID = l.InvoiceID AND NOT COALESCE(i.IsDeleted, false) AND NOT COALESCE(i.Voided, false)
+  JOIN Clients c ON c.ClientID = i.ClientID
+  JOIN MCBBillingRecords r ON r.BillingRecordID = l.BillingRecordID
+  JOIN MCBBillingTypes t ON t.BillingTypeID = r.BillingTypeID AND t.BillingTypeType = 1
+  WHERE NOT l.IsDeleted AND i.InvoiceDate >= date_trunc('day', p_StartDate) AND i.InvoiceDate < date_trunc('day', p_EndDate) + interval '1 day'
+  GROUP BY c.ClientID, c.ClientName ORDER BY c.ClientName;
+$$;
