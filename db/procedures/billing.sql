@@ -1238,3 +1238,194 @@ RETURNS integer LANGUAGE sql AS $$
                     WHERE l.ARTransactionID = p_ARTransactionID AND l.EmployeeID = p_EmployeeID AND l.Type = COALESCE(p_Type, 0));
   SELECT 0;
 $$;
+
+-- ===================================================================== GL reports (089_Reports) (bill-ledger)
+
+-- The client's accounts with their activity in a range: Balance in the account type's own sign (debits less credits on a
+-- debit-positive type, credits less debits otherwise) and how many GL lines made it. p_CC null: all cost centers together
+-- (CostCenterID 0); else only the lines of that cost center (0: lines without one), each row under it.
+CREATE OR REPLACE FUNCTION billing_rpt_balances(p_ClientID integer, p_Start timestamp, p_End timestamp, p_CC integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer, AccountType varchar, ParentID integer,
+               CategoryID integer, CategoryName varchar, DisplayOrder integer, Reserve boolean, CostCenterID integer, CostCenterName varchar,
+               Balance numeric(19,4), TransactionCount integer)
+LANGUAGE sql AS $$
+  SELECT a.AccountID, a.AccountNumber::varchar, a.AccountName::varchar, a.AccountTypeID, t.AccountType::varchar, COALESCE(a.ParentID, 0),
+         COALESCE(a.AcctCategoryID, 0), c.CategoryName::varchar, COALESCE(a.DisplayOrder, 0), COALESCE(a.Reserve, false),
+         COALESCE(p_CC, 0), cc.CostCenterName::varchar,
+         (COALESCE(sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END), 0) * CASE WHEN COALESCE(t.DebitPositive, true) THEN 1 ELSE -1 END)::numeric(19,4),
+         count(g.GLID)::integer
+  FROM Accounts a LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+  LEFT JOIN AccountCategories c ON c.AcctCategoryID = a.AcctCategoryID
+  LEFT JOIN CostCenters cc ON cc.CostCenterID = p_CC
+  LEFT JOIN GeneralLedger g ON g.AccountID = a.AccountID AND NOT COALESCE(g.IsDeleted, false)
+       AND g.PostingDate >= p_Start AND g.PostingDate <= p_End AND (p_CC IS NULL OR COALESCE(g.CostCenterID, 0) = p_CC)
+  WHERE a.ClientID = p_ClientID AND NOT COALESCE(a.IsDeleted, false)
+  GROUP BY a.AccountID, t.AccountType, t.DebitPositive, c.CategoryName, cc.CostCenterName
+  ORDER BY c.CategoryName, a.AccountNumber;
+$$;
+
+-- Income statements, budget comparisons: "EXEC [LoadReportingAccountBalancesByRange] clientID, start, end".
+CREATE OR REPLACE FUNCTION LoadReportingAccountBalancesByRange(p_ClientID integer, p_Start timestamp, p_End timestamp)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer, AccountType varchar, ParentID integer,
+               CategoryID integer, CategoryName varchar, DisplayOrder integer, Reserve boolean, CostCenterID integer, CostCenterName varchar,
+               Balance numeric(19,4), TransactionCount integer)
+LANGUAGE sql AS $$ SELECT * FROM billing_rpt_balances(p_ClientID, p_Start, p_End, NULL) $$;
+
+-- Income statement and budget comparisons by cost center: "EXEC [LoadReportingAccountBalancesByRangeCC] clientID, start, end,
+-- costCenterID" (0: every cost center together).
+CREATE OR REPLACE FUNCTION LoadReportingAccountBalancesByRangeCC(p_ClientID integer, p_Start timestamp, p_End timestamp, p_CostCenterID integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer, AccountType varchar, ParentID integer,
+               CategoryID integer, CategoryName varchar, DisplayOrder integer, Reserve boolean, CostCenterID integer, CostCenterName varchar,
+               Balance numeric(19,4), TransactionCount integer)
+LANGUAGE sql AS $$ SELECT * FROM billing_rpt_balances(p_ClientID, p_Start, p_End, NULLIF(p_CostCenterID, 0)) $$;
+
+-- IncomeStatement (one cost center at a time): "EXEC [LoadReportingCCAccountBalancesByRange] clientID, start, end, costCenterID"
+-- (0: the lines without a cost center).
+CREATE OR REPLACE FUNCTION LoadReportingCCAccountBalancesByRange(p_ClientID integer, p_Start timestamp, p_End timestamp, p_CostCenterID integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer, AccountType varchar, ParentID integer,
+               CategoryID integer, CategoryName varchar, DisplayOrder integer, Reserve boolean, CostCenterID integer, CostCenterName varchar,
+               Balance numeric(19,4), TransactionCount integer)
+LANGUAGE sql AS $$ SELECT * FROM billing_rpt_balances(p_ClientID, p_Start, p_End, COALESCE(p_CostCenterID, 0)) $$;
+
+-- The client's budget of a year (its approved one first, else the latest): per account (and cost center with p_CC not
+-- null; 0 every cost center) the amount budgeted in the fiscal months from .. to (0-11).
+CREATE OR REPLACE FUNCTION billing_rpt_budget(p_ClientID integer, p_Year integer, p_FromMonth integer, p_ToMonth integer, p_CC integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, CategoryName varchar, CostCenterID integer,
+               BudgetedAmount numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT a.AccountID, a.AccountNumber::varchar, a.AccountName::varchar, t.AccountType::varchar, c.CategoryName::varchar, COALESCE(p_CC, 0),
+         COALESCE(sum(bi.Amount), 0)::numeric(19,4)
+  FROM (SELECT b.BudgetID FROM Budgets b WHERE b.ClientID = p_ClientID AND b.Year = p_Year AND NOT COALESCE(b.IsDeleted, false)
+        ORDER BY COALESCE(b.Approved, false) DESC, b.BudgetID DESC LIMIT 1) bud
+  JOIN BudgetLines bl ON bl.BudgetID = bud.BudgetID AND NOT COALESCE(bl.IsDeleted, false)
+       AND (COALESCE(p_CC, 0) = 0 OR COALESCE(bl.CostCenterID, 0) = p_CC)
+  JOIN BudgetItems bi ON bi.BudgetLineID = bl.BudgetLineID AND NOT COALESCE(bi.IsDeleted, false) AND bi.Month BETWEEN p_FromMonth AND p_ToMonth
+  JOIN Accounts a ON a.AccountID = bl.AccountID
+  LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID LEFT JOIN AccountCategories c ON c.AcctCategoryID = a.AcctCategoryID
+  GROUP BY a.AccountID, t.AccountType, c.CategoryName
+  ORDER BY c.CategoryName, a.AccountNumber;
+$$;
+
+-- Budget comparisons: "EXEC [LoadReportingAccountBudgetedByRange] clientID, year, fromMonth, toMonth".
+CREATE OR REPLACE FUNCTION LoadReportingAccountBudgetedByRange(p_ClientID integer, p_Year integer, p_FromMonth integer, p_ToMonth integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, CategoryName varchar, CostCenterID integer,
+               BudgetedAmount numeric(19,4))
+LANGUAGE sql AS $$ SELECT * FROM billing_rpt_budget(p_ClientID, p_Year, p_FromMonth, p_ToMonth, NULL) $$;
+
+-- Budget comparisons: "EXEC [LoadReportingAnnualBudget] clientID, year" -> the whole year's budget per account.
+CREATE OR REPLACE FUNCTION LoadReportingAnnualBudget(p_ClientID integer, p_Year integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, CategoryName varchar, CostCenterID integer,
+               BudgetedAmount numeric(19,4))
+LANGUAGE sql AS $$ SELECT * FROM billing_rpt_budget(p_ClientID, p_Year, 0, 11, NULL) $$;
+
+-- By cost center: "EXEC [LoadReportingAnnualBudgetCC] clientID, year, costCenterID" (0: every cost center).
+CREATE OR REPLACE FUNCTION LoadReportingAnnualBudgetCC(p_ClientID integer, p_Year integer, p_CostCenterID integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, CategoryName varchar, CostCenterID integer,
+               BudgetedAmount numeric(19,4))
+LANGUAGE sql AS $$ SELECT * FROM billing_rpt_budget(p_ClientID, p_Year, 0, 11, COALESCE(p_CostCenterID, 0)) $$;
+
+-- Cash flow statements: an account's balance before the range, its debits and credits in it and its balance at the end
+-- (debits less credits); p_CC not null: only that cost center's lines (0: those without one).
+CREATE OR REPLACE FUNCTION billing_rpt_cashflow(p_ClientID integer, p_AccountID integer, p_Start timestamp, p_End timestamp, p_CC integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, CostCenterID integer, BeginningBalance numeric(19,4),
+               DebitAmount numeric(19,4), CreditAmount numeric(19,4), EndingBalance numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT a.AccountID, a.AccountNumber::varchar, a.AccountName::varchar, COALESCE(p_CC, 0),
+         COALESCE(sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END) FILTER (WHERE g.PostingDate < p_Start), 0)::numeric(19,4),
+         COALESCE(sum(g.Amount) FILTER (WHERE g.Debit AND g.PostingDate >= p_Start), 0)::numeric(19,4),
+         COALESCE(sum(g.Amount) FILTER (WHERE NOT g.Debit AND g.PostingDate >= p_Start), 0)::numeric(19,4),
+         COALESCE(sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END), 0)::numeric(19,4)
+  FROM Accounts a LEFT JOIN GeneralLedger g ON g.AccountID = a.AccountID AND NOT COALESCE(g.IsDeleted, false) AND g.PostingDate <= p_End
+       AND (p_CC IS NULL OR COALESCE(g.CostCenterID, 0) = p_CC)
+  WHERE a.AccountID = p_AccountID AND (COALESCE(p_ClientID, 0) = 0 OR a.ClientID = p_ClientID)
+  GROUP BY a.AccountID;
+$$;
+
+-- CashFlowStatement: "[GetCashFlowAccountBalances]" (@ClientID, @AccountID, @StartDate, @EndDate).
+CREATE OR REPLACE FUNCTION GetCashFlowAccountBalances(p_ClientID integer, p_AccountID integer, p_StartDate timestamp, p_EndDate timestamp)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, CostCenterID integer, BeginningBalance numeric(19,4),
+               DebitAmount numeric(19,4), CreditAmount numeric(19,4), EndingBalance numeric(19,4))
+LANGUAGE sql AS $$ SELECT * FROM billing_rpt_cashflow(p_ClientID, p_AccountID, p_StartDate, p_EndDate, NULL) $$;
+
+-- CashFlowStatementCC: "[GetCashFlowAccountBalancesByCC]" (@ClientID, @AccountID, @StartDate, @EndDate, @CostCenterID).
+CREATE OR REPLACE FUNCTION GetCashFlowAccountBalancesByCC(p_ClientID integer, p_AccountID integer, p_StartDate timestamp, p_EndDate timestamp,
+                                                          p_CostCenterID integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, CostCenterID integer, BeginningBalance numeric(19,4),
+               DebitAmount numeric(19,4), CreditAmount numeric(19,4), EndingBalance numeric(19,4))
+LANGUAGE sql AS $$ SELECT * FROM billing_rpt_cashflow(p_ClientID, p_AccountID, p_StartDate, p_EndDate, COALESCE(p_CostCenterID, 0)) $$;
+
+-- Reserve statements: the client's reserve accounts with their balance at the fiscal year's start (BeginBalance), what was put
+-- in (YTDAllocation: debits) and taken out (YTDDisbursement: credits) since, and the balance at the date; p_CC as above.
+CREATE OR REPLACE FUNCTION billing_rpt_reserve(p_ClientID integer, p_AsOf timestamp, p_CC integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, BeginBalance numeric(19,4), YTDAllocation numeric(19,4),
+               YTDDisbursement numeric(19,4), Balance numeric(19,4))
+LANGUAGE sql AS $$
+  WITH fy AS (
+    SELECT make_timestamp(EXTRACT(year FROM p_AsOf)::integer - CASE WHEN EXTRACT(month FROM p_AsOf) < COALESCE(NULLIF(c.FYStartMonth, 0), 1) THEN 1 ELSE 0 END,
+                          COALESCE(NULLIF(c.FYStartMonth, 0), 1), 1, 0, 0, 0) AS FYStart
+    FROM Clients c WHERE c.ClientID = p_ClientID)
+  SELECT a.AccountID, a.AccountNumber::varchar, a.AccountName::varchar,
+         COALESCE(sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END) FILTER (WHERE g.PostingDate < fy.FYStart), 0)::numeric(19,4),
+         COALESCE(sum(g.Amount) FILTER (WHERE g.Debit AND g.PostingDate >= fy.FYStart), 0)::numeric(19,4),
+         COALESCE(sum(g.Amount) FILTER (WHERE NOT g.Debit AND g.PostingDate >= fy.FYStart), 0)::numeric(19,4),
+         COALESCE(sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END), 0)::numeric(19,4)
+  FROM fy CROSS JOIN Accounts a
+  LEFT JOIN GeneralLedger g ON g.AccountID = a.AccountID AND NOT COALESCE(g.IsDeleted, false) AND g.PostingDate <= p_AsOf
+       AND (p_CC IS NULL OR COALESCE(g.CostCenterID, 0) = p_CC)
+  WHERE a.ClientID = p_ClientID AND COALESCE(a.Reserve, false) AND NOT COALESCE(a.IsDeleted, false)
+  GROUP BY a.AccountID ORDER BY a.AccountNumber;
+$$;
+
+-- The same accounts' allocations and disbursements in a period.
+CREATE OR REPLACE FUNCTION billing_rpt_reserve_period(p_ClientID integer, p_Start timestamp, p_End timestamp, p_CC integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, PeriodAllocation numeric(19,4), PeriodDisbursement numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT a.AccountID, a.AccountNumber::varchar, a.AccountName::varchar,
+         COALESCE(sum(g.Amount) FILTER (WHERE g.Debit), 0)::numeric(19,4), COALESCE(sum(g.Amount) FILTER (WHERE NOT g.Debit), 0)::numeric(19,4)
+  FROM Accounts a
+  LEFT JOIN GeneralLedger g ON g.AccountID = a.AccountID AND NOT COALESCE(g.IsDeleted, false) AND g.PostingDate >= p_Start AND g.PostingDate <= p_End
+       AND (p_CC IS NULL OR COALESCE(g.CostCenterID, 0) = p_CC)
+  WHERE a.ClientID = p_ClientID AND COALESCE(a.Reserve, false) AND NOT COALESCE(a.IsDeleted, false)
+  GROUP BY a.AccountID ORDER BY a.AccountNumber;
+$$;
+
+-- ReserveStatement: "EXEC [GetReportingReserveStatementData] clientID, asOf" and "...ByPeriod clientID, start, end";
+-- ReserveStatementCC: the same with the cost center last.
+CREATE OR REPLACE FUNCTION GetReportingReserveStatementData(p_ClientID integer, p_AsOf timestamp)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, BeginBalance numeric(19,4), YTDAllocation numeric(19,4),
+               YTDDisbursement numeric(19,4), Balance numeric(19,4))
+LANGUAGE sql AS $$ SELECT * FROM billing_rpt_reserve(p_ClientID, p_AsOf, NULL) $$;
+
+CREATE OR REPLACE FUNCTION GetReportingReserveStatementDataCC(p_ClientID integer, p_AsOf timestamp, p_CostCenterID integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, BeginBalance numeric(19,4), YTDAllocation numeric(19,4),
+               YTDDisbursement numeric(19,4), Balance numeric(19,4))
+LANGUAGE sql AS $$ SELECT * FROM billing_rpt_reserve(p_ClientID, p_AsOf, COALESCE(p_CostCenterID, 0)) $$;
+
+CREATE OR REPLACE FUNCTION GetReportingReserveStatementDataByPeriod(p_ClientID integer, p_Start timestamp, p_End timestamp)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, PeriodAllocation numeric(19,4), PeriodDisbursement numeric(19,4))
+LANGUAGE sql AS $$ SELECT * FROM billing_rpt_reserve_period(p_ClientID, p_Start, p_End, NULL) $$;
+
+CREATE OR REPLACE FUNCTION GetReportingReserveStatementDataByPeriodCC(p_ClientID integer, p_Start timestamp, p_End timestamp, p_CostCenterID integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, PeriodAllocation numeric(19,4), PeriodDisbursement numeric(19,4))
+LANGUAGE sql AS $$ SELECT * FROM billing_rpt_reserve_period(p_ClientID, p_Start, p_End, COALESCE(p_CostCenterID, 0)) $$;
+
+-- CashStatement: "[RPT_CashStatement]" (@AccountID, @StartDate, @EndDate) -> two result sets, each handed over as a cursor: the
+-- account's GL lines in the range (with the check number of the payment that made a line), and its balance before the range
+-- (BeginBalance, debits less credits).
+CREATE OR REPLACE FUNCTION RPT_CashStatement(p_AccountID integer, p_StartDate timestamp, p_EndDate timestamp)
+RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+BEGIN
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'rpt_cashstatement_lines') THEN EXECUTE 'CLOSE rpt_cashstatement_lines'; END IF;
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'rpt_cashstatement_begin') THEN EXECUTE 'CLOSE rpt_cashstatement_begin'; END IF;
+  EXECUTE format('DECLARE rpt_cashstatement_lines CURSOR WITH HOLD FOR
+    SELECT g.GLID, g.TransactionID, g.PostingDate, g.Description, g.Amount, g.Debit, COALESCE(g.Source, 0) AS Source,
+           (SELECT p.CheckNumber FROM Payments p WHERE p.GLTransactionID = g.TransactionID AND NOT COALESCE(p.IsDeleted, false) LIMIT 1) AS CheckNumber
+    FROM GeneralLedger g
+    WHERE g.AccountID = %s AND NOT COALESCE(g.IsDeleted, false) AND g.PostingDate >= %L AND g.PostingDate <= %L
+    ORDER BY g.PostingDate, g.GLID', COALESCE(p_AccountID, 0), p_StartDate, p_EndDate);
+  EXECUTE format('DECLARE rpt_cashstatement_begin CURSOR WITH HOLD FOR
+    SELECT COALESCE(sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END), 0)::numeric(19,4) AS BeginBalance
+    FROM GeneralLedger g WHERE g.AccountID = %s AND NOT COALESCE(g.IsDeleted, false) AND g.PostingDate < %L', COALESCE(p_AccountID, 0), p_StartDate);
+  RETURN NEXT 'rpt_cashstatement_lines';
+  RETURN NEXT 'rpt_cashstatement_begin';
+END $$;
