@@ -1109,11 +1109,12 @@ LANGUAGE sql AS $$
   ORDER BY x.UnitAccountID, x.PostingDate, x.ARTransactionID;
 $$;
 
--- The statement lines of accounts for a period: for each transaction account, its balance brought forward to the
--- period's start (SortOrder 0, 'Previous Balance') and the entries in the period (SortOrder 1). With p_LastZero the
--- period starts at the last day before its start on which the account's balance stood at zero.
+-- The statement lines of accounts for a period, for each contact the account's statement goes to (its owners and primary
+-- contact; 0 where it has none) and each transaction account: the balance brought forward to the period's start (SortOrder 1),
+-- the entries in the period (SortOrder 2, with the amount still open) and the balance at its end (SortOrder 3). With p_LastZero
+-- the period starts at the last day before its start on which the account's balance stood at zero.
 CREATE OR REPLACE FUNCTION billing_statement_lines(p_ClientID integer, p_UnitAccountID integer, p_PrevDate timestamp, p_CurDate timestamp, p_LastZero boolean)
-RETURNS TABLE (UnitAccountID integer, TAcctID integer, TAcctName varchar, "Date" timestamp, Description varchar, Amount numeric(19,4),
+RETURNS TABLE (UnitAccountID integer, ContactID integer, TAcctID integer, TAcctName varchar, "Date" timestamp, Description varchar, Amount numeric(19,4),
                OpenAmount numeric(19,4), SortOrder integer, DateCreated timestamp, ARTransactionID integer, PostingCodeID integer)
 LANGUAGE sql AS $$
   WITH t AS (
@@ -1126,30 +1127,44 @@ LANGUAGE sql AS $$
            CASE WHEN COALESCE(p_LastZero, false)
                 THEN COALESCE((SELECT max(t.PostingDate) FROM t WHERE t.UnitAccountID = ua.UnitAccountID AND t.Running = 0 AND t.PostingDate <= p_PrevDate), p_PrevDate)
                 ELSE p_PrevDate END AS StartDate
-    FROM UnitAccounts ua WHERE ua.UnitAccountID IN (SELECT DISTINCT t.UnitAccountID FROM t))
-  SELECT s.UnitAccountID, t.TAcctID, ta.TAcctName, max(s.StartDate), 'Previous Balance'::varchar, sum(t.Amount)::numeric(19,4), sum(t.Amount)::numeric(19,4),
-         0, max(s.StartDate), 0, 0
-  FROM s JOIN t ON t.UnitAccountID = s.UnitAccountID AND t.PostingDate <= s.StartDate LEFT JOIN TransactionAccounts ta ON ta.TAcctID = t.TAcctID
-  GROUP BY s.UnitAccountID, t.TAcctID, ta.TAcctName
-  UNION ALL
-  SELECT t.UnitAccountID, t.TAcctID, ta.TAcctName, t.PostingDate, t.Description, t.Amount,
-         (t.Amount - sign(t.Amount) * COALESCE((SELECT sum(ap.Amount) FROM AppliedPayments ap
-                                                WHERE (ap.ARTransChargeID = t.ARTransactionID OR ap.ARTransPaymentID = t.ARTransactionID)
-                                                  AND NOT COALESCE(ap.IsDeleted, false) AND NOT COALESCE(ap.Reversed, false)), 0))::numeric(19,4),
-         1, t.PostingDate, t.ARTransactionID, t.PostingCodeID
-  FROM s JOIN t ON t.UnitAccountID = s.UnitAccountID AND t.PostingDate > s.StartDate LEFT JOIN TransactionAccounts ta ON ta.TAcctID = t.TAcctID
-  ORDER BY 1, 2, 8, 4, 10;
+    FROM UnitAccounts ua WHERE ua.UnitAccountID IN (SELECT DISTINCT t.UnitAccountID FROM t)),
+  c AS (
+    SELECT s.UnitAccountID, COALESCE(l.ContactID, 0) AS ContactID
+    FROM s LEFT JOIN LinkContactToUnitAccount l ON l.UnitAccountID = s.UnitAccountID AND NOT COALESCE(l.IsDeleted, false)
+         AND (COALESCE(l.IsOwner, false) OR COALESCE(l.IsPrimary, false) OR NOT COALESCE(l.IsOccupant, false))),
+  lines AS (
+    SELECT s.UnitAccountID, t.TAcctID, ta.TAcctName::varchar AS TAcctName, max(s.StartDate) AS "Date", 'Previous Balance'::varchar AS Description,
+           sum(t.Amount) FILTER (WHERE t.PostingDate <= s.StartDate) AS Amount, sum(t.Amount) FILTER (WHERE t.PostingDate <= s.StartDate) AS OpenAmount,
+           1 AS SortOrder, max(s.StartDate) AS DateCreated, 0 AS ARTransactionID, 0 AS PostingCodeID
+    FROM s JOIN t ON t.UnitAccountID = s.UnitAccountID LEFT JOIN TransactionAccounts ta ON ta.TAcctID = t.TAcctID
+    GROUP BY s.UnitAccountID, t.TAcctID, ta.TAcctName
+    UNION ALL
+    SELECT t.UnitAccountID, t.TAcctID, ta.TAcctName::varchar, t.PostingDate, t.Description, t.Amount,
+           (t.Amount - sign(t.Amount) * COALESCE((SELECT sum(ap.Amount) FROM AppliedPayments ap
+                                                  WHERE (ap.ARTransChargeID = t.ARTransactionID OR ap.ARTransPaymentID = t.ARTransactionID)
+                                                    AND NOT COALESCE(ap.IsDeleted, false) AND NOT COALESCE(ap.Reversed, false)), 0)),
+           2, t.PostingDate, t.ARTransactionID, t.PostingCodeID
+    FROM s JOIN t ON t.UnitAccountID = s.UnitAccountID AND t.PostingDate > s.StartDate LEFT JOIN TransactionAccounts ta ON ta.TAcctID = t.TAcctID
+    UNION ALL
+    SELECT s.UnitAccountID, t.TAcctID, ta.TAcctName::varchar, p_CurDate, 'Ending Balance'::varchar, sum(t.Amount), sum(t.Amount), 3, p_CurDate, 0, 0
+    FROM s JOIN t ON t.UnitAccountID = s.UnitAccountID LEFT JOIN TransactionAccounts ta ON ta.TAcctID = t.TAcctID
+    GROUP BY s.UnitAccountID, t.TAcctID, ta.TAcctName)
+  SELECT l.UnitAccountID, c.ContactID, l.TAcctID, l.TAcctName, l."Date", l.Description, COALESCE(l.Amount, 0)::numeric(19,4),
+         COALESCE(l.OpenAmount, 0)::numeric(19,4), l.SortOrder, l.DateCreated, l.ARTransactionID, l.PostingCodeID
+  FROM lines l JOIN c ON c.UnitAccountID = l.UnitAccountID
+  ORDER BY 1, 2, 3, 9, 5, 11;
 $$;
 
 -- Statements: "EXEC [GetPeriodStatementData] unitAccountID, prevDate, curDate, useLastZeroBalanceDate" -> the account's lines.
 CREATE OR REPLACE FUNCTION GetPeriodStatementData(p_UnitAccountID integer, p_PrevDate timestamp, p_CurDate timestamp, p_UseLastZeroBalanceDate boolean)
-RETURNS TABLE (UnitAccountID integer, TAcctID integer, TAcctName varchar, "Date" timestamp, Description varchar, Amount numeric(19,4),
+RETURNS TABLE (UnitAccountID integer, ContactID integer, TAcctID integer, TAcctName varchar, "Date" timestamp, Description varchar, Amount numeric(19,4),
                OpenAmount numeric(19,4), SortOrder integer, DateCreated timestamp, ARTransactionID integer, PostingCodeID integer)
 LANGUAGE sql AS $$ SELECT * FROM billing_statement_lines(NULL, p_UnitAccountID, p_PrevDate, p_CurDate, p_UseLastZeroBalanceDate) $$;
 
--- StatementDataLoader: "EXEC GetPeriodStatementDataByClient clientID, start, end" -> every account's lines of the client.
+-- StatementDataLoader: "EXEC GetPeriodStatementDataByClient clientID, start, end" -> every account's lines of the client (the
+-- loader asks for the period in slices, keeping the first slice's opening and the last slice's closing balances).
 CREATE OR REPLACE FUNCTION GetPeriodStatementDataByClient(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp)
-RETURNS TABLE (UnitAccountID integer, TAcctID integer, TAcctName varchar, "Date" timestamp, Description varchar, Amount numeric(19,4),
+RETURNS TABLE (UnitAccountID integer, ContactID integer, TAcctID integer, TAcctName varchar, "Date" timestamp, Description varchar, Amount numeric(19,4),
                OpenAmount numeric(19,4), SortOrder integer, DateCreated timestamp, ARTransactionID integer, PostingCodeID integer)
 LANGUAGE sql AS $$ SELECT * FROM billing_statement_lines(p_ClientID, NULL, p_StartDate, p_EndDate, false) $$;
 
