@@ -1110,9 +1110,10 @@ LANGUAGE sql AS $$
 $$;
 
 -- The statement lines of accounts for a period, for each contact the account's statement goes to (its owners and primary
--- contact; 0 where it has none) and each transaction account: the balance brought forward to the period's start (SortOrder 1),
--- the entries in the period (SortOrder 2, with the amount still open) and the balance at its end (SortOrder 3). With p_LastZero
--- the period starts at the last day before its start on which the account's balance stood at zero.
+-- contact; 0 where it has none) and each transaction account: the balance brought forward from before the period's first day
+-- (SortOrder 1), the entries from its first to its last day (SortOrder 2, with the amount still open) and the balance at the
+-- end of its last day (SortOrder 3). With p_LastZero the period starts the day after the last day before its start on which
+-- the account's balance stood at zero.
 CREATE OR REPLACE FUNCTION billing_statement_lines(p_ClientID integer, p_UnitAccountID integer, p_PrevDate timestamp, p_CurDate timestamp, p_LastZero boolean)
 RETURNS TABLE (UnitAccountID integer, ContactID integer, TAcctID integer, TAcctName varchar, "Date" timestamp, Description varchar, Amount numeric(19,4),
                OpenAmount numeric(19,4), SortOrder integer, DateCreated timestamp, ARTransactionID integer, PostingCodeID integer)
@@ -1121,12 +1122,13 @@ LANGUAGE sql AS $$
     SELECT a.*, sum(a.Amount) OVER (PARTITION BY a.UnitAccountID ORDER BY a.PostingDate, a.ARTransactionID) AS Running
     FROM ARTransactions a JOIN UnitAccounts ua ON ua.UnitAccountID = a.UnitAccountID
     WHERE (p_UnitAccountID IS NULL OR a.UnitAccountID = p_UnitAccountID) AND (p_ClientID IS NULL OR ua.ClientID = p_ClientID)
-      AND NOT COALESCE(a.IsDeleted, false) AND a.PostingDate <= p_CurDate),
+      AND NOT COALESCE(a.IsDeleted, false) AND a.PostingDate < p_CurDate::date + 1),
   s AS (
     SELECT ua.UnitAccountID,
            CASE WHEN COALESCE(p_LastZero, false)
-                THEN COALESCE((SELECT max(t.PostingDate) FROM t WHERE t.UnitAccountID = ua.UnitAccountID AND t.Running = 0 AND t.PostingDate <= p_PrevDate), p_PrevDate)
-                ELSE p_PrevDate END AS StartDate
+                THEN COALESCE((SELECT max(t.PostingDate)::date + 1 FROM t WHERE t.UnitAccountID = ua.UnitAccountID AND t.Running = 0 AND t.PostingDate < p_PrevDate::date),
+                              p_PrevDate::date)
+                ELSE p_PrevDate::date END::timestamp AS StartDate
     FROM UnitAccounts ua WHERE ua.UnitAccountID IN (SELECT DISTINCT t.UnitAccountID FROM t)),
   c AS (
     SELECT s.UnitAccountID, COALESCE(l.ContactID, 0) AS ContactID
@@ -1134,7 +1136,7 @@ LANGUAGE sql AS $$
          AND (COALESCE(l.IsOwner, false) OR COALESCE(l.IsPrimary, false) OR NOT COALESCE(l.IsOccupant, false))),
   lines AS (
     SELECT s.UnitAccountID, t.TAcctID, ta.TAcctName::varchar AS TAcctName, max(s.StartDate) AS "Date", 'Previous Balance'::varchar AS Description,
-           sum(t.Amount) FILTER (WHERE t.PostingDate <= s.StartDate) AS Amount, sum(t.Amount) FILTER (WHERE t.PostingDate <= s.StartDate) AS OpenAmount,
+           sum(t.Amount) FILTER (WHERE t.PostingDate < s.StartDate) AS Amount, sum(t.Amount) FILTER (WHERE t.PostingDate < s.StartDate) AS OpenAmount,
            1 AS SortOrder, max(s.StartDate) AS DateCreated, 0 AS ARTransactionID, 0 AS PostingCodeID
     FROM s JOIN t ON t.UnitAccountID = s.UnitAccountID LEFT JOIN TransactionAccounts ta ON ta.TAcctID = t.TAcctID
     GROUP BY s.UnitAccountID, t.TAcctID, ta.TAcctName
@@ -1144,7 +1146,7 @@ LANGUAGE sql AS $$
                                                   WHERE (ap.ARTransChargeID = t.ARTransactionID OR ap.ARTransPaymentID = t.ARTransactionID)
                                                     AND NOT COALESCE(ap.IsDeleted, false) AND NOT COALESCE(ap.Reversed, false)), 0)),
            2, t.PostingDate, t.ARTransactionID, t.PostingCodeID
-    FROM s JOIN t ON t.UnitAccountID = s.UnitAccountID AND t.PostingDate > s.StartDate LEFT JOIN TransactionAccounts ta ON ta.TAcctID = t.TAcctID
+    FROM s JOIN t ON t.UnitAccountID = s.UnitAccountID AND t.PostingDate >= s.StartDate LEFT JOIN TransactionAccounts ta ON ta.TAcctID = t.TAcctID
     UNION ALL
     SELECT s.UnitAccountID, t.TAcctID, ta.TAcctName::varchar, p_CurDate, 'Ending Balance'::varchar, sum(t.Amount), sum(t.Amount), 3, p_CurDate, 0, 0
     FROM s JOIN t ON t.UnitAccountID = s.UnitAccountID LEFT JOIN TransactionAccounts ta ON ta.TAcctID = t.TAcctID
