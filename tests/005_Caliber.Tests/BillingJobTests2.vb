@@ -1,0 +1,93 @@
+Imports System.Reflection
+Imports Xunit
+
+' More billing jobs (issue 21) on the local database, through the program's own forms and classes,
+' behind the edition check, on the sample association 1 'Willow Creek HOA'.
+Public Class BillingJobTests2
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Caliber.Globals.DT = mDB.Data
+        Common_Objects.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+        Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
+        Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+    End Sub
+
+    Private Sub Exec(sql As String)
+        Dim er As String = ""
+        Assert.True(mDB.Data.ExecuteSQL(sql, er), er)
+    End Sub
+
+    Private Shared Function Member(o As Object, name As String) As Object
+        Return o.GetType().GetField(name, Any).GetValue(o)
+    End Function
+
+    Private Shared Function Nodes(tree As DevExpress.XtraTreeList.TreeList) As IEnumerable(Of DevExpress.XtraTreeList.Nodes.TreeListNode)
+        Return tree.GetNodeList().Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)()
+    End Function
+
+    ' Billing preview (frmBillingPreviewDX): a billing record is listed under its association with
+    ' the next date it posts on, and no more once it has ended.
+    <Fact>
+    Public Sub BillingPreview_ListsARunningRecordWithItsNextPostingDate_AndLeavesAnEndedOneOut()
+        Exec("DELETE FROM BillingRuns; DELETE FROM BillingRecords;" &
+             "INSERT INTO BillingRecords (ClientID, Name, PostingCodeID, Amount, CalcType, PostingDay, Frequency, StartDate, EndDate) VALUES " &
+             "(1, 'Monthly Dues', 1, 150, 0, 1, 0, '2020-01-01', '2099-12-31'), (1, 'Old Dues', 1, 90, 0, 1, 0, '2020-01-01', '2021-12-31')")
+        Dim nextFirst As Date = If(Today.Day = 1, Today, New Date(Today.Year, Today.Month, 1).AddMonths(1))
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmBillingPreviewDX(True, 600, 800, False)
+                        f.LoadForm()
+                        Dim listed = Nodes(CType(Member(f, "_tvMain"), DevExpress.XtraTreeList.TreeList)) _
+                                     .Where(Function(n) TypeOf n.Tag Is Common_Objects.BillingRecord).ToList()
+                        Dim record = CType(listed.Single().Tag, Common_Objects.BillingRecord)
+                        Assert.Equal("Monthly Dues", record.Name)
+                        Assert.Equal(nextFirst, record.NextPostingDate.Date)
+                        Assert.Equal(1, CType(listed.Single().ParentNode.Tag, Common_Objects.DataItemObject).MyDataRow("ClientID"))
+                    End Using
+                End Sub)
+    End Sub
+
+    ' Statements (StatementDataLoader): the period is read in slices; the lines keep the balance
+    ' brought forward of the first slice, every entry, and the ending balance of the last slice.
+    <Fact>
+    Public Sub StatementData_ReadInSlices_KeepsOneOpeningAndOneClosingBalance()
+        Assert.True(mDB.Data.SetSetting(Caliber.StatementDataLoader.ChunkMonthsSettingName, "1"))
+        Dim ds As New System.Data.DataSet
+        Dim er As String = ""
+        Assert.True(Caliber.StatementDataLoader.LoadTransactionData(1, #1/5/2026#, #2/28/2026#, ds, er), er)
+        ' Account WCH-0002: charged 150 on 1/1, paid 100 on 1/15.
+        Dim lines = ds.Tables("TransactionData").Select("UnitAccountID = 2 AND TAcctID = 1", "SortOrder, Date")
+        Assert.Equal({1, 2, 3}, lines.Select(Function(r) CInt(r("SortOrder"))).ToArray())
+        Assert.Equal({150D, -100D, 50D}, lines.Select(Function(r) CDec(r("Amount"))).ToArray())
+        Assert.True(mDB.Data.SetSetting(Caliber.StatementDataLoader.ChunkMonthsSettingName, "12"))
+    End Sub
+
+    ' Coupons (frmRunCoupons): an association with coupon settings is listed with the billing
+    ' records coupons are printed for; a record drafted by ACH is not.
+    <Fact>
+    Public Sub RunCoupons_ListsTheAssociationsCouponRecords_ButNotAnACHRecord()
+        Exec("DELETE FROM ClientCouponSettings; INSERT INTO ClientCouponSettings (ClientID, ClientCouponTypeID, ClientCouponCode) VALUES (1, 1, 'WCH');" &
+             "DELETE FROM BillingRuns; DELETE FROM BillingRecords;" &
+             "INSERT INTO BillingRecords (ClientID, Name, Description, PostingCodeID, Amount, CalcType, PostingDay, Frequency, StartDate, EndDate, ACH) VALUES " &
+             "(1, 'Dues', 'Monthly dues', 1, 150, 0, 1, 0, '2026-01-01', '2099-12-31', false), (1, 'Drafted', 'Drafted dues', 1, 150, 0, 1, 0, '2026-01-01', '2099-12-31', true)")
+        Dim duesID As Integer, er As String = ""
+        Assert.True(mDB.Data.SelectScalarInteger("SELECT BillingRecordID FROM BillingRecords WHERE Name = 'Dues'", duesID, er), er)
+        Assert.True(mDB.Data.SetSetting("Ticket69499_LoadFullClient", "false"))
+        Caliber.Globals.gCore.LoadStubs()
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmRunCoupons()
+                        f.LoadTreeView()
+                        Dim tree = CType(Member(f, "_tvMain"), DevExpress.XtraTreeList.TreeList)
+                        Dim client = Nodes(tree).Single(Function(n) TypeOf n.Tag Is SharedObjects.ComboObj)
+                        Assert.Equal(1, CType(client.Tag, SharedObjects.ComboObj).ID)
+                        Dim records = client.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode).Select(Function(n) CType(n.Tag, SharedObjects.ClientBillingRecord)).ToList()
+                        Assert.Equal(duesID, records.Single().BillingRecordID)
+                    End Using
+                End Sub)
+    End Sub
+End Class

@@ -1,0 +1,86 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+' More ledger jobs (issue 24) through the program's own forms, on the local database, from the point
+' behind the edition check: bank reconciliation reports, the master chart, corporate accounting.
+Public Class LedgerJobTests2
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Caliber.Globals.DT = mDB.Data
+        Common_Objects.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+        Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
+    End Sub
+
+    Private Sub Exec(sql As String)
+        Dim er As String = ""
+        Assert.True(mDB.Data.ExecuteSQL(sql, er), er)
+    End Sub
+
+    Private Shared Function Member(o As Object, name As String) As Object
+        Return o.GetType().GetField(name, Any).GetValue(o)
+    End Function
+
+    ' Bank reconciliation (frmPriorReconReports): the bank account's kept reports of both kinds are
+    ' listed newest first; another account's are not.
+    <Fact>
+    Public Sub PriorReconciliationReports_AreListedNewestFirst_ForTheirAccountOnly()
+        Dim recon As Integer = AlmeVo.Enums.ReportTypes.ReconReport, outstanding As Integer = AlmeVo.Enums.ReportTypes.OISummary
+        Exec("DELETE FROM Reports; INSERT INTO Reports (ReportDate, ReportType, RefID, HTML) VALUES " &
+             $"('2026-01-31', {recon}, 1, '<p>jan</p>'), ('2026-02-28', {outstanding}, 1, '<p>feb</p>'), ('2026-03-31', {recon}, 2, '<p>other</p>')")
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmPriorReconReports(1)
+                        Dim rows = CType(Member(f, "_dgMain"), DataGridView).Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).ToList()
+                        Assert.Equal({"Reconciliation Report - Outstanding Items Only", "Reconciliation Report"}, rows.Select(Function(r) CStr(r.Cells(1).Value)).ToArray())
+                        Assert.Equal(#2/28/2026#, CDate(rows(0).Cells(0).Value))
+                    End Using
+                End Sub)
+    End Sub
+
+    ' Master chart of accounts (propagating): a master account goes into an association's chart
+    ' once; propagating it again adds no second copy.
+    <Fact>
+    Public Sub PropagatingAMasterAccount_AddsItToTheAssociationsChartOnce()
+        Exec("DELETE FROM Accounts WHERE AccountNumber = '6100'; INSERT INTO Accounts (ClientID, AccountNumber, AccountName, AccountTypeID) VALUES (0, '6100', 'Landscaping', 5)")
+        Dim masterID As Long, count As Long, er As String = ""
+        Assert.True(mDB.Data.SelectScalarInteger("SELECT AccountID FROM Accounts WHERE ClientID = 0 AND AccountNumber = '6100'", masterID, er), er)
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmMasterChartOfAccounts(True)
+                        Dim propagate = GetType(Caliber.frmMasterChartOfAccounts).GetMethod("PropagateAccount", Any)
+                        propagate.Invoke(f, {2, New ArrayList From {CInt(masterID)}})
+                        propagate.Invoke(f, {2, New ArrayList From {CInt(masterID)}})
+                    End Using
+                End Sub)
+        Assert.True(mDB.Data.SelectScalarInteger("SELECT count(*) FROM Accounts WHERE ClientID = 2 AND AccountNumber = '6100' AND AccountName = 'Landscaping'", count, er), er)
+        Assert.Equal(1L, count)
+    End Sub
+
+    ' Corporate accounting (the client dashboard's accounting summary): the association's corporate
+    ' transaction accounts are listed with what it owes the management company in each, the
+    ' default one starred.
+    <Fact>
+    Public Sub CorporateAccountingSummary_ListsTheAssociationsBalances()
+        Exec("DELETE FROM TransactionAccounts WHERE TAcctName = 'Corporate Fees';" &
+             "INSERT INTO TransactionAccounts (TAcctName, IsCorpAcctTA) VALUES ('Corporate Fees', true);" &
+             "DELETE FROM LinkClientToTransactionAccount WHERE ClientID = 1;" &
+             "INSERT INTO LinkClientToTransactionAccount (ClientID, TAcctID, IsDefault) SELECT 1, TAcctID, true FROM TransactionAccounts WHERE TAcctName = 'Corporate Fees';" &
+             "DELETE FROM ARTransactions WHERE UnitAccountID = -1;" &
+             "INSERT INTO ARTransactions (ClientID, UnitAccountID, TAcctID, PostingCodeID, PostingDate, Amount, Description) " &
+             "SELECT 1, -1, TAcctID, 1, '2026-02-01', a, 'Management fee' FROM TransactionAccounts, (VALUES (1250), (-1000)) v(a) WHERE TAcctName = 'Corporate Fees'")
+        Sta.Run(Sub()
+                    Using c As New Caliber.frmMCBTAccounts()
+                        c.LoadForm(1, 0)
+                        Dim grid = CType(Member(c, "_dgMain"), ControlsLib.DJDataGridView)
+                        Dim row = grid.AllRows.Single()
+                        Assert.Equal("*Corporate Fees", CStr(grid.GetCellValue(row, 0)))
+                        Assert.Equal(250D, CDec(grid.GetCellValue(row, 1)))
+                    End Using
+                End Sub)
+    End Sub
+End Class
