@@ -1271,9 +1271,12 @@ LANGUAGE sql AS $$
   ORDER BY t.ARTransactionID;
 $$;
 
--- frmTransferTransactions: "[TransferARTransactionTAcct]" (@ArtID, @TAcctID, @UserID) -> the entry moves to the transaction account.
+-- frmTransferTransactions: "[TransferARTransactionTAcct]" (@ArtID, @TAcctID, @UserID) -> the entry moves to the transaction account;
+-- the applications of payments it was part of are reversed (as the form warns).
 CREATE OR REPLACE FUNCTION TransferARTransactionTAcct(p_ARTransactionID integer, p_TAcctID integer, p_UserID integer)
 RETURNS integer LANGUAGE sql AS $$
+  UPDATE AppliedPayments SET Reversed = true, ReversalDate = LOCALTIMESTAMP, ModifiedBy = p_UserID, LastModified = LOCALTIMESTAMP
+  WHERE (ARTransChargeID = p_ARTransactionID OR ARTransPaymentID = p_ARTransactionID) AND NOT COALESCE(Reversed, false) AND NOT COALESCE(IsDeleted, false);
   UPDATE ARTransactions SET TAcctID = p_TAcctID, ModifiedBy = p_UserID, LastModified = LOCALTIMESTAMP WHERE ARTransactionID = p_ARTransactionID;
   SELECT 0;
 $$;
