@@ -59,12 +59,13 @@ Public Class BillingJobTests2
         Assert.True(mDB.Data.SetSetting(Caliber.StatementDataLoader.ChunkMonthsSettingName, "1"))
         Dim ds As New System.Data.DataSet
         Dim er As String = ""
-        Assert.True(Caliber.StatementDataLoader.LoadTransactionData(1, #1/5/2026#, #2/28/2026#, ds, er), er)
+        Dim loaded As Boolean = Caliber.StatementDataLoader.LoadTransactionData(1, #1/5/2026#, #2/28/2026#, ds, er)
+        Assert.True(mDB.Data.SetSetting(Caliber.StatementDataLoader.ChunkMonthsSettingName, "12"))
+        Assert.True(loaded, er)
         ' Account WCH-0002: charged 150 on 1/1, paid 100 on 1/15.
         Dim lines = ds.Tables("TransactionData").Select("UnitAccountID = 2 AND TAcctID = 1", "SortOrder, Date")
         Assert.Equal({1, 2, 3}, lines.Select(Function(r) CInt(r("SortOrder"))).ToArray())
         Assert.Equal({150D, -100D, 50D}, lines.Select(Function(r) CDec(r("Amount"))).ToArray())
-        Assert.True(mDB.Data.SetSetting(Caliber.StatementDataLoader.ChunkMonthsSettingName, "12"))
     End Sub
 
     ' Coupons (frmRunCoupons): an association with coupon settings is listed with the billing

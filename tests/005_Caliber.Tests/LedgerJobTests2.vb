@@ -59,6 +59,24 @@ Public Class LedgerJobTests2
                 End Sub)
         Assert.True(mDB.Data.SelectScalarInteger("SELECT count(*) FROM Accounts WHERE ClientID = 2 AND AccountNumber = '6100' AND AccountName = 'Landscaping'", count, er), er)
         Assert.Equal(1L, count)
+        Exec("DELETE FROM Accounts WHERE AccountNumber = '6100'")
+    End Sub
+
+    ' Transferring entries between transaction accounts (frmTransferTransactions): an entry of a
+    ' delinquency is bound to the other entries of that delinquency, so they move together.
+    <Fact>
+    Public Sub TransferTransactions_BindsADelinquentEntryToTheOtherEntriesOfItsDelinquency()
+        Exec("UPDATE ARTransactions SET DelinquencyID = 77 WHERE ARTransactionID IN (3, 6)")
+        Dim ds As New System.Data.DataSet, er As String = ""
+        Assert.True(mDB.Data.SelectFill("EXEC LoadUnitTransactionAccountDetails 3, 1", "D", ds, er), er)
+        Dim charge As New Common_Objects.ARTransaction(ds.Tables("D").Select("ARTransactionID = 3").Single(), 0)
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmTransferTransactions(New ArrayList From {charge}, New ArrayList From {New SharedObjects.ComboObj(2, "Fees")},
+                                                                   New ArrayList From {Drawing.Color.White}, 1)
+                        Assert.Equal({6}, charge.BoundTransactions.Cast(Of Integer).ToArray())
+                    End Using
+                End Sub)
+        Exec("UPDATE ARTransactions SET DelinquencyID = NULL WHERE DelinquencyID = 77")
     End Sub
 
     ' Corporate accounting (the client dashboard's accounting summary): the association's corporate
@@ -68,7 +86,6 @@ Public Class LedgerJobTests2
     Public Sub CorporateAccountingSummary_ListsTheAssociationsBalances()
         Exec("DELETE FROM TransactionAccounts WHERE TAcctName = 'Corporate Fees';" &
              "INSERT INTO TransactionAccounts (TAcctName, IsCorpAcctTA) VALUES ('Corporate Fees', true);" &
-             "DELETE FROM LinkClientToTransactionAccount WHERE ClientID = 1;" &
              "INSERT INTO LinkClientToTransactionAccount (ClientID, TAcctID, IsDefault) SELECT 1, TAcctID, true FROM TransactionAccounts WHERE TAcctName = 'Corporate Fees';" &
              "DELETE FROM ARTransactions WHERE UnitAccountID = -1;" &
              "INSERT INTO ARTransactions (ClientID, UnitAccountID, TAcctID, PostingCodeID, PostingDate, Amount, Description) " &
@@ -82,5 +99,7 @@ Public Class LedgerJobTests2
                         Assert.Equal(250D, CDec(grid.GetCellValue(row, 1)))
                     End Using
                 End Sub)
+        Exec("DELETE FROM ARTransactions WHERE UnitAccountID = -1; DELETE FROM LinkClientToTransactionAccount WHERE TAcctID IN " &
+             "(SELECT TAcctID FROM TransactionAccounts WHERE TAcctName = 'Corporate Fees'); DELETE FROM TransactionAccounts WHERE TAcctName = 'Corporate Fees'")
     End Sub
 End Class
