@@ -803,3 +803,646 @@ LANGUAGE sql AS $$
   WHERE u.ClientID = p_ClientID AND NOT COALESCE(u.IsDeleted, false)
   ORDER BY g.GroupName, u.LotNumber, u.UnitNumber, u.UnitID;
 $$;
+
+-- ===================================================================== transaction accounts and AR entries (bill-ledger)
+
+-- frmTransactionAccount, frmRentalUnitTransactionAccount (a refund's invoice): "FindExistingInvoice" (@PayeeID, @Amount,
+-- @UnitAccountID) -> the payee's open refund invoices of that amount for the account (its number in the line's
+-- description), one row per line item, the rows of an invoice together.
+CREATE OR REPLACE FUNCTION FindExistingInvoice(p_PayeeID integer, p_Amount numeric, p_UnitAccountID integer)
+RETURNS TABLE (InvoiceID integer, InvoiceNumber varchar, InvoiceDate timestamp, Amount numeric(19,4), PaymentGLAccountID integer,
+               LineItemID integer, ExpenseGLAccountID integer, LineItemAmount numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT i.InvoiceID, i.InvoiceNumber, i.InvoiceDate, i.Amount, i.PaymentGLAccountID, li.LineItemID, li.ExpenseGLAccountID, li.Amount
+  FROM Invoices i JOIN InvoiceLineItems li ON li.InvoiceID = i.InvoiceID AND NOT COALESCE(li.IsDeleted, false)
+  WHERE i.PayeeID = p_PayeeID AND i.Amount = p_Amount AND NOT COALESCE(i.IsDeleted, false) AND NOT COALESCE(i.Voided, false)
+    AND EXISTS (SELECT 1 FROM InvoiceLineItems l2 JOIN UnitAccounts ua ON ua.UnitAccountID = p_UnitAccountID
+                WHERE l2.InvoiceID = i.InvoiceID AND l2.Description LIKE '%Acct #: ' || ua.AccountNumber || '-%')
+  ORDER BY i.InvoiceID, li.LineItemID;
+$$;
+
+-- frmTransactionAccount, frmRentalUnitTransactionAccount (reversing an entry sent to the collections firm):
+-- "EXEC iColligoReversePosting refNumber" -> the firm's transaction of that number is no longer posted.
+CREATE OR REPLACE FUNCTION iColligoReversePosting(p_RefNumber integer)
+RETURNS integer LANGUAGE sql AS $$
+  UPDATE iColligoTransactions SET Posted = false, ARTransactionID = NULL WHERE AccountTransID = p_RefNumber;
+  SELECT 0;
+$$;
+
+-- frmTransactionAccount, frmRentalUnitTransactionAccount, frmDelinquencyViewer (starting a delinquency):
+-- "EXEC [LoadClientDelinquencySettingsByClient] clientID" -> the client's process links (DPLinks) and fee type
+-- links (DFTLinks) to posting codes: two result sets, each handed over as a cursor.
+CREATE OR REPLACE FUNCTION LoadClientDelinquencySettingsByClient(p_ClientID integer)
+RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+BEGIN
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadclientdelinquencysettingsbyclient_dp') THEN EXECUTE 'CLOSE loadclientdelinquencysettingsbyclient_dp'; END IF;
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadclientdelinquencysettingsbyclient_dft') THEN EXECUTE 'CLOSE loadclientdelinquencysettingsbyclient_dft'; END IF;
+  EXECUTE format('DECLARE loadclientdelinquencysettingsbyclient_dp CURSOR WITH HOLD FOR
+    SELECT l.DelinquencyProcessID, l.ClientID, l.PostingCodeID FROM LinkClientPCtoDelinquencyProcess l WHERE l.ClientID = %s ORDER BY l.DelinquencyProcessID', COALESCE(p_ClientID, 0));
+  EXECUTE format('DECLARE loadclientdelinquencysettingsbyclient_dft CURSOR WITH HOLD FOR
+    SELECT l.FeeTypeID, l.ClientID, l.PostingCodeID FROM LinkClientPCtoDelinquencyFeeType l WHERE l.ClientID = %s ORDER BY l.FeeTypeID', COALESCE(p_ClientID, 0));
+  RETURN NEXT 'loadclientdelinquencysettingsbyclient_dp';
+  RETURN NEXT 'loadclientdelinquencysettingsbyclient_dft';
+END $$;
+
+-- The same callers, FrmGroupedDelinquency: "EXEC [LoadClientProcessOverride] clientID, processID" -> the client's
+-- override of the process (days to start, balances, fee cost center).
+CREATE OR REPLACE FUNCTION LoadClientProcessOverride(p_ClientID integer, p_ProcessID integer)
+RETURNS TABLE (ID integer, ClientID integer, DelinquencyProcessID integer, DaysToStartProcess integer, MinimumBalance numeric(19,4),
+               MaximumBalance numeric(19,4), FeeCostCenterOption integer, FeeCostCenterID integer)
+LANGUAGE sql AS $$
+  SELECT o.ID, o.ClientID, o.DelinquencyProcessID, o.DaysToStartProcess, o.MinimumBalance, o.MaximumBalance, COALESCE(o.FeeCostCenterOption, 0), COALESCE(o.FeeCostCenterID, 0)
+  FROM DelinquencyProcessOverrides o
+  WHERE o.ClientID = p_ClientID AND o.DelinquencyProcessID = p_ProcessID AND NOT COALESCE(o.IsDeleted, false) ORDER BY o.ID;
+$$;
+
+-- The same callers, ArchitecturalProcess: "EXEC [LoadClientDelinquencyOverrides] clientID" -> the client's stage
+-- overrides, with the template's name and the stage's master order.
+CREATE OR REPLACE FUNCTION LoadClientDelinquencyOverrides(p_ClientID integer)
+RETURNS TABLE (OverrideID integer, StageID integer, ClientID integer, ProcessID integer, Excluded boolean, SendLetter boolean, SendLetterOptional boolean,
+               SendStatement boolean, SendStatementOptional boolean, StatementHold boolean, StatementNote text, IncludeCoupon boolean, OverrideMailMatrix boolean,
+               TemplateID integer, TemplateName varchar, AssessFine boolean, FollowUpDays integer, DisplayOrder integer, MasterDisplayOrder integer,
+               DoNotAcceptPayment boolean, DoNotAllowWebLogin boolean, ShowOnReports boolean, ManualStage boolean, ResaleStatusID integer, AutoClose integer,
+               SendToAllAddressess boolean, CollateStatementsAndLetters boolean, CalculationType integer, AdvanceIf boolean, AdvanceMinimumAmount numeric(19,4),
+               RepeatIf boolean, RepeatMinimumAmount numeric(19,4), NoActionIf boolean, NoActionMinimumAmount numeric(19,4), SendToiColligo boolean,
+               iColligoFirmID integer, DoNotSendViolation boolean, MailingType integer)
+LANGUAGE sql AS $$
+  SELECT o.OverrideID, o.StageID, o.ClientID, o.ProcessID, COALESCE(o.Excluded, false), COALESCE(o.SendLetter, false), COALESCE(o.SendLetterOptional, false),
+         COALESCE(o.SendStatement, false), COALESCE(o.SendStatementOptional, false), COALESCE(o.StatementHold, false), COALESCE(o.StatementNote, ''),
+         COALESCE(o.IncludeCoupon, false), COALESCE(o.OverrideMailMatrix, false), COALESCE(o.TemplateID, 0), COALESCE(t.Name, '')::varchar,
+         COALESCE(o.AssessFine, false), COALESCE(o.FollowUpDays, 0), COALESCE(o.DisplayOrder, 0), COALESCE(s.MasterDisplayOrder, s.DisplayOrder, 0),
+         COALESCE(o.DoNotAcceptPayment, false), COALESCE(o.DoNotAllowWebLogin, false), COALESCE(o.ShowOnReports, false), COALESCE(o.ManualStage, false),
+         COALESCE(o.ResaleStatusID, 0), COALESCE(o.AutoClose, 0), COALESCE(o.SendToAllAddressess, false), COALESCE(o.CollateStatementsAndLetters, false),
+         COALESCE(o.CalculationType, 0), COALESCE(o.AdvanceIf, false), COALESCE(o.AdvanceMinimumAmount, 0), COALESCE(o.RepeatIf, false),
+         COALESCE(o.RepeatMinimumAmount, 0), COALESCE(o.NoActionIf, false), COALESCE(o.NoActionMinimumAmount, 0), COALESCE(o.SendToiColligo, false),
+         COALESCE(o.iColligoFirmID, 0), COALESCE(o.DoNotSendViolation, false), COALESCE(o.MailingType, 0)
+  FROM DelinquencyOverrides o LEFT JOIN DelinquencyStages s ON s.StageID = o.StageID LEFT JOIN Templates t ON t.TemplateID = o.TemplateID
+  WHERE o.ClientID = p_ClientID AND o.StageID IS NOT NULL AND NOT COALESCE(o.IsDeleted, false)
+  ORDER BY o.ProcessID, o.DisplayOrder, o.StageID;
+$$;
+
+-- The same callers: "EXEC [LoadAllClientDelinquencyStageFeeOverrides] clientID" -> the client's fee overrides of every stage.
+CREATE OR REPLACE FUNCTION LoadAllClientDelinquencyStageFeeOverrides(p_ClientID integer)
+RETURNS TABLE (OverrideID integer, ClientID integer, FeeID integer, FeeTypeID integer, FeeTypeName varchar, ProcessID integer, StageID integer, Description varchar,
+               Amount numeric(19,4), OriginalAmount numeric(19,4), Percentage numeric(19,4), PercentageAmount numeric(19,4), Included boolean)
+LANGUAGE sql AS $$
+  SELECT o.OverrideID, o.ClientID, o.FeeID, o.FeeTypeID, ft.FeeTypeName, o.ProcessID, o.StageID, o.Description, o.Amount,
+         COALESCE(f.Amount, o.Amount), o.Percentage, COALESCE(o.PercentageAmount, o.Amount), COALESCE(o.Included, true)
+  FROM DelinquencyStageFeeOverrides o LEFT JOIN DelinquencyFeeTypes ft ON ft.FeeTypeID = o.FeeTypeID LEFT JOIN DelinquencyStageFees f ON f.FeeID = o.FeeID
+  WHERE o.ClientID = p_ClientID AND NOT COALESCE(o.IsDeleted, false) ORDER BY o.StageID, o.OverrideID;
+$$;
+
+-- frmTransactionAccount, frmRentalUnitTransactionAccount, Statements, PrintEngine (coupons): "EXEC [LoadDefaultAutomationBankAccount]
+-- clientID" -> the bank of the client's first active operating bank account, its name as the legal name on the remit block.
+CREATE OR REPLACE FUNCTION LoadDefaultAutomationBankAccount(p_ClientID integer)
+RETURNS TABLE (AccountID integer, LegalName varchar, BankID integer, Name varchar, ShortName varchar, Branch varchar, BranchIdentifier varchar, Office varchar, Contact varchar, Address1 varchar, Address2 varchar, City varchar, State varchar, Zip varchar, Country varchar, Fax varchar, Mobile varchar, RoutingNumber varchar, DepositRoutingNumber varchar, AltDestinationRoutingNumber varchar, Fractional varchar, RemitAddress1 varchar, RemitAddress2 varchar, RemitCity varchar, RemitState varchar, RemitZip varchar, RemitCountry varchar, BankFormatID integer, ACHCompanyIDType integer, CouponSettingID integer, CustomFileID integer, IntegrationPartnerID integer, LockboxType integer, ManualLockboxTaskAgentJobID integer, TaskAgentCredentialId integer, ScanLineType integer, PPOutputType integer, MgmtCoID varchar, ELMENIAMgmtCoAuthKey varchar, CABMOHUname varchar, CABMOHPword varchar, PPBIAPICode varchar, PPBIBEBCompanyID varchar, PPBIPWD varchar, NoPositivePay boolean, RemoveTAcctExtension boolean, UnbalancedACH boolean, UseAdvancedIntegration integer, UseCheckaltIntegration boolean, UseNachaWebHeader boolean)
+LANGUAGE sql AS $$
+  SELECT a.AccountID, b.Name, b.BankID, b.Name, b.ShortName, b.Branch, b.BranchIdentifier, b.Office, b.Contact, b.Address1, b.Address2, b.City, b.State, b.Zip, b.Country, b.Fax, b.Mobile, b.RoutingNumber, b.DepositRoutingNumber, b.AltDestinationRoutingNumber, b.Fractional, b.RemitAddress1, b.RemitAddress2, b.RemitCity, b.RemitState, b.RemitZip, b.RemitCountry, b.BankFormatID, b.ACHCompanyIDType, b.CouponSettingID, b.CustomFileID, b.IntegrationPartnerID, b.LockboxType, b.ManualLockboxTaskAgentJobID, b.TaskAgentCredentialId, b.ScanLineType, b.PPOutputType, b.MgmtCoID, b.ELMENIAMgmtCoAuthKey, b.CABMOHUname, b.CABMOHPword, b.PPBIAPICode, b.PPBIBEBCompanyID, b.PPBIPWD, b.NoPositivePay, b.RemoveTAcctExtension, b.UnbalancedACH, b.UseAdvancedIntegration, b.UseCheckaltIntegration, b.UseNachaWebHeader
+  FROM Accounts a JOIN Banks b ON b.BankID = a.BankID AND NOT COALESCE(b.IsDeleted, false)
+  WHERE a.ClientID = p_ClientID AND a.BankID > 0 AND NOT COALESCE(a.IsDeleted, false) AND NOT COALESCE(a.Inactive, false)
+  ORDER BY COALESCE(a.Reserve, false), a.AccountNumber LIMIT 1;
+$$;
+
+-- ===================================================================== billing entry and preview (bill-ledger)
+
+-- The next date a billing record posts on from a day on: its posting day (the month's last day where the month is
+-- shorter) in every 1, 3, 6, 12 or 4 months from its start month by Frequency (Monthly 0, Quarterly 1, SemiAnnually 2,
+-- Annually 3, Triannually 5), every day for Daily (4); after its last run and up to its end date, else null.
+CREATE OR REPLACE FUNCTION billing_next_posting_date(p_BillingRecordID integer, p_From date)
+RETURNS date LANGUAGE sql AS $$
+  WITH b AS (
+    SELECT br.*, GREATEST(p_From, COALESCE((SELECT max(r.PostingDate)::date + 1 FROM BillingRuns r WHERE r.BillingRecordID = br.BillingRecordID), p_From),
+                          br.StartDate::date) AS FromDate,
+           CASE COALESCE(br.Frequency, 0) WHEN 1 THEN 3 WHEN 2 THEN 6 WHEN 3 THEN 12 WHEN 5 THEN 4 ELSE 1 END AS Step
+    FROM BillingRecords br WHERE br.BillingRecordID = p_BillingRecordID)
+  SELECT CASE WHEN b.Frequency = 4 THEN (CASE WHEN b.FromDate <= COALESCE(b.EndDate::date, 'infinity') THEN b.FromDate END)
+    ELSE (SELECT min(d) FROM (
+            SELECT (m + make_interval(days => LEAST(GREATEST(COALESCE(b.PostingDay, 1), 1),
+                      EXTRACT(day FROM m + interval '1 month' - interval '1 day')::integer) - 1))::date AS d
+            FROM generate_series(date_trunc('month', b.StartDate), date_trunc('month', b.FromDate) + make_interval(months => b.Step),
+                                 make_interval(months => b.Step)) m) x
+          WHERE d >= b.FromDate AND d <= COALESCE(b.EndDate::date, 'infinity')) END
+  FROM b;
+$$;
+
+-- frmBillingPreviewDX: "EXEC [LoadAllEligibleBillingRecords] all, days, today" -> the billing records (not deleted, not ended)
+-- with their next posting date (PostingDate): every one with all = 1, else those posting within the days from today.
+CREATE OR REPLACE FUNCTION LoadAllEligibleBillingRecords(p_All integer, p_Days integer, p_Today timestamp)
+RETURNS TABLE (BillingRecordID integer, ClientID integer, Name varchar, PostingCodeID integer, Description varchar, Amount numeric(19,4),
+               CalcType integer, PostingDay integer, Frequency integer, StartDate timestamp, EndDate timestamp, ACH boolean,
+               CostCenterID integer, BilledItemType integer, RecordNumber integer, AppendFrequency boolean, AssetTypeID integer,
+               TAcctID integer, RegularAssessment boolean, SpecialAssessment boolean, Rounding integer, RentalBRType integer, PostingDate timestamp)
+LANGUAGE sql AS $$
+  SELECT * FROM (
+    SELECT b.BillingRecordID, b.ClientID, b.Name, b.PostingCodeID, b.Description, b.Amount, COALESCE(b.CalcType, 0), COALESCE(b.PostingDay, 1),
+           COALESCE(b.Frequency, 0), b.StartDate, b.EndDate, COALESCE(b.ACH, false), COALESCE(b.CostCenterID, 0), COALESCE(b.BilledItemType, 0),
+           COALESCE(b.RecordNumber, 0), COALESCE(b.AppendFrequency, false), COALESCE(b.AssetTypeID, 0), COALESCE(b.TAcctID, 0),
+           COALESCE(b.RegularAssessment, false), COALESCE(b.SpecialAssessment, false), COALESCE(b.Rounding, 0), COALESCE(b.RentalBRType, 0),
+           billing_next_posting_date(b.BillingRecordID, p_Today::date)::timestamp AS PostingDate
+    FROM BillingRecords b WHERE NOT COALESCE(b.IsDeleted, false) AND COALESCE(b.EndDate, 'infinity') > p_Today::date) x
+  WHERE x.PostingDate IS NOT NULL AND (p_All = 1 OR x.PostingDate <= p_Today::date + COALESCE(p_Days, 0))
+  ORDER BY x.ClientID, x.Name, x.BillingRecordID;
+$$;
+
+-- frmBillingPreviewDX: "LoadPostingCode" (@PostingCodeID) -> the posting code.
+CREATE OR REPLACE FUNCTION LoadPostingCode(p_PostingCodeID integer)
+RETURNS SETOF PostingCodes LANGUAGE sql AS $$
+  SELECT * FROM PostingCodes WHERE PostingCodeID = p_PostingCodeID;
+$$;
+
+-- frmBillingPreviewDX (removing a billing record import): "DeleteImportProcess" (@ImportDefinitionID, @UserID) -> the import
+-- definition is flagged deleted, so the import list leaves it out.
+CREATE OR REPLACE FUNCTION DeleteImportProcess(p_ImportDefinitionID integer, p_UserID integer)
+RETURNS integer LANGUAGE sql AS $$
+  UPDATE ImportDefinitions SET IsDeleted = true, ModifiedBy = p_UserID, LastModified = LOCALTIMESTAMP WHERE ImportDefinitionID = p_ImportDefinitionID;
+  SELECT 0;
+$$;
+
+-- ===================================================================== billing records (bill-ledger)
+
+-- frmBillingRecord (saving a copy of a record): "EXEC [CopyBRException] fromID, toID" -> the exceptions linked to the
+-- record copied from are linked to the new record too.
+CREATE OR REPLACE FUNCTION CopyBRException(p_FromBillingRecordID integer, p_ToBillingRecordID integer)
+RETURNS integer LANGUAGE sql AS $$
+  INSERT INTO ExceptionBRLinks (ExceptionID, BillingRecordID)
+  SELECT l.ExceptionID, p_ToBillingRecordID FROM ExceptionBRLinks l
+  WHERE l.BillingRecordID = p_FromBillingRecordID
+    AND NOT EXISTS (SELECT 1 FROM ExceptionBRLinks x WHERE x.ExceptionID = l.ExceptionID AND x.BillingRecordID = p_ToBillingRecordID);
+  SELECT 0;
+$$;
+
+-- frmBillingRecord: "EXEC LoadBillingRecordItems brID, billedItemType" -> the items the record bills (homes for type 0,
+-- ItemID their UnitID) with the home's group, lot, address and billing values.
+CREATE OR REPLACE FUNCTION LoadBillingRecordItems(p_BillingRecordID integer, p_BilledItemType integer)
+RETURNS TABLE (ItemID integer, GroupName varchar, LotNumber varchar, Address1 varchar, Address2 varchar, UnitNumber varchar,
+               BillableSQFT integer, BillingValue numeric(28,12), RentalAmount numeric(19,4), Processed boolean)
+LANGUAGE sql AS $$
+  SELECT i.UnitID, g.GroupName::varchar, u.LotNumber::varchar, u.Address1::varchar, u.Address2::varchar, u.UnitNumber::varchar,
+         COALESCE(u.BillableSQFT, 0)::integer, COALESCE(u.BillingValue, 0)::numeric(28,12), COALESCE(u.RentalAmount, 0)::numeric(19,4), COALESCE(i.Processed, false)
+  FROM BillingRecordItems i LEFT JOIN Units u ON u.UnitID = i.UnitID AND COALESCE(p_BilledItemType, 0) = 0 LEFT JOIN Groups g ON g.GroupID = u.GroupID
+  WHERE i.BillingRecordID = p_BillingRecordID
+  ORDER BY g.GroupName, u.LotNumber, u.UnitNumber, i.UnitID;
+$$;
+
+-- frmBillingRecord (a rental client's record billed by group): "EXEC [LoadAllRentalGroupsFromClientID] clientID" -> the
+-- client's groups as the items to pick (ItemID the GroupID), with their homes' square feet, billing values and rents.
+CREATE OR REPLACE FUNCTION LoadAllRentalGroupsFromClientID(p_ClientID integer)
+RETURNS TABLE (ItemID integer, GroupName varchar, LotNumber varchar, Address1 varchar, Address2 varchar, UnitNumber varchar,
+               BillableSQFT integer, BillingValue numeric(28,12), RentalAmount numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT g.GroupID, g.GroupName::varchar, ''::varchar, ''::varchar, ''::varchar, g.GroupCode::varchar,
+         COALESCE(sum(u.BillableSQFT), 0)::integer, COALESCE(sum(u.BillingValue), 0)::numeric(28,12), COALESCE(sum(u.RentalAmount), 0)::numeric(19,4)
+  FROM Groups g LEFT JOIN Units u ON u.GroupID = g.GroupID AND NOT COALESCE(u.IsDeleted, false)
+  WHERE g.ClientID = p_ClientID AND NOT COALESCE(g.IsDeleted, false)
+  GROUP BY g.GroupID, g.GroupName, g.GroupCode ORDER BY g.GroupName, g.GroupID;
+$$;
+
+-- frmBillingRecord (billing assets): "EXEC [LoadAssetTypesForClient] primaryType, clientID" -> the asset types of the primary
+-- type that the client has assets of.
+CREATE OR REPLACE FUNCTION LoadAssetTypesForClient(p_AssetPrimaryType integer, p_ClientID integer)
+RETURNS TABLE (ID integer, AssetTypeName varchar, AssetPrimaryType integer)
+LANGUAGE sql AS $$
+  SELECT t.ID, t.AssetTypeName, t.AssetPrimaryType FROM AssetTypes t
+  WHERE t.AssetPrimaryType = p_AssetPrimaryType AND NOT COALESCE(t.IsDeleted, false)
+    AND EXISTS (SELECT 1 FROM Assets a WHERE a.AssetType = t.ID AND a.ClientID = p_ClientID AND NOT COALESCE(a.IsDeleted, false))
+  ORDER BY t.AssetTypeName;
+$$;
+
+-- BillingRecord (a rental owner record): "[LoadRentalGroupBillingRecordItems]" (@ClientID, @StartDate, @EndDate, @BillingRecordID)
+-- -> for each owner account of the client, the homes of its group with the rents charged (charges) and received
+-- (payments) on their accounts between the dates.
+CREATE OR REPLACE FUNCTION LoadRentalGroupBillingRecordItems(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp, p_BillingRecordID integer)
+RETURNS TABLE (ClientID integer, BillingRecordID integer, StartDate timestamp, EndDate timestamp, ParentUnitAccountID integer, UnitID integer,
+               RentsCharged numeric(19,4), RentsReceived numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT p.ClientID, p_BillingRecordID, p_StartDate, p_EndDate, p.UnitAccountID, u.UnitID,
+         COALESCE((SELECT sum(t.Amount) FROM ARTransactions t JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID
+                   WHERE ua.UnitID = u.UnitID AND t.Amount > 0 AND t.PostingDate::date BETWEEN p_StartDate::date AND p_EndDate::date), 0),
+         COALESCE((SELECT sum(t.Amount) FROM ARTransactions t JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID
+                   WHERE ua.UnitID = u.UnitID AND t.Amount < 0 AND t.PostingDate::date BETWEEN p_StartDate::date AND p_EndDate::date), 0)
+  FROM UnitAccounts p JOIN Units u ON u.GroupID = p.GroupID AND NOT COALESCE(u.IsDeleted, false)
+  WHERE p.ClientID = p_ClientID AND p.GroupID > 0 AND NOT COALESCE(p.IsDeleted, false)
+  ORDER BY p.UnitAccountID, u.UnitID;
+$$;
+
+-- BillingRecord (a rental owner record with a fee code): "[LoadRentalMgmtFeeTypesForBilling]" (@ClientID, @SystemRentalFeeTypeID)
+-- -> the client's homes' management fees of that kind (FeeType, Amount, MinimumAmount per UnitID).
+CREATE OR REPLACE FUNCTION LoadRentalMgmtFeeTypesForBilling(p_ClientID integer, p_SystemRentalFeeTypeID integer)
+RETURNS TABLE (RentalFeeID integer, UnitID integer, FeeType integer, Amount numeric(19,4), MinimumAmount numeric(19,4), SystemRentalFeeTypeID integer)
+LANGUAGE sql AS $$
+  SELECT f.RentalFeeID, f.UnitID, COALESCE(f.FeeType, 0), COALESCE(f.Amount, 0), COALESCE(f.MinimumAmount, 0), f.SystemRentalFeeTypeID
+  FROM RentalMgmtFees f JOIN Units u ON u.UnitID = f.UnitID AND u.ClientID = p_ClientID
+  WHERE f.SystemRentalFeeTypeID = p_SystemRentalFeeTypeID AND NOT COALESCE(f.IsDeleted, false)
+  ORDER BY f.UnitID, f.RentalFeeID;
+$$;
+
+-- ===================================================================== statements (bill-ledger)
+
+-- frmRunStatements, frmTemplatesCE (the tree): "EXEC LoadChildClients objectType, objectID" -> the clients under a division
+-- (0) or client (1), with how many clients and groups are under each (Children).
+CREATE OR REPLACE FUNCTION LoadChildClients(p_ObjectType integer, p_ObjectID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, DivisionID integer, ParentID integer, ParentType integer, Children integer)
+LANGUAGE sql AS $$
+  SELECT c.ClientID, c.ClientName::varchar, c.DivisionID, c.ParentID, c.ParentType,
+         ((SELECT count(*) FROM Clients x WHERE x.ParentType = 1 AND x.ParentID = c.ClientID AND NOT COALESCE(x.IsDeleted, false))
+          + (SELECT count(*) FROM Groups g WHERE g.ClientID = c.ClientID AND NOT COALESCE(g.IsDeleted, false)))::integer
+  FROM Clients c
+  WHERE NOT COALESCE(c.IsDeleted, false) AND COALESCE(c.ParentType, 0) = p_ObjectType AND COALESCE(c.ParentID, 0) = p_ObjectID
+  ORDER BY c.ClientName;
+$$;
+
+-- frmRunStatements, frmUnitSelection: "EXEC LoadGroups objectType, objectID" -> the groups under a client (1) or group (2),
+-- with how many groups are under each (Children).
+CREATE OR REPLACE FUNCTION LoadGroups(p_ObjectType integer, p_ObjectID integer)
+RETURNS TABLE (GroupID integer, ClientID integer, GroupName varchar, GroupCode varchar, ParentID integer, ParentType integer, Children integer)
+LANGUAGE sql AS $$
+  SELECT g.GroupID, g.ClientID, g.GroupName::varchar, g.GroupCode::varchar, g.ParentID, g.ParentType,
+         (SELECT count(*) FROM Groups x WHERE x.ParentType = 2 AND x.ParentID = g.GroupID AND NOT COALESCE(x.IsDeleted, false))::integer
+  FROM Groups g
+  WHERE NOT COALESCE(g.IsDeleted, false) AND COALESCE(g.ParentType, 0) = p_ObjectType AND COALESCE(g.ParentID, 0) = p_ObjectID
+  ORDER BY g.GroupName;
+$$;
+
+-- Statements (a kept delinquency statement): "LoadDelinquencyStatements" (@RefID, @RefType) -> the statements kept for it.
+CREATE OR REPLACE FUNCTION LoadDelinquencyStatements(p_RefID integer, p_RefType integer)
+RETURNS TABLE (StatementID integer, StatementDate timestamp)
+LANGUAGE sql AS $$
+  SELECT s.StatementID, s.StatementDate FROM Statements s WHERE s.RefID = p_RefID AND s.RefType = p_RefType ORDER BY s.StatementDate DESC, s.StatementID DESC;
+$$;
+
+-- frmRunStatements: "EXEC [GetACHUnitPaymentPlansByClient] clientID" -> the active automatic payment plans of the client's accounts.
+CREATE OR REPLACE FUNCTION GetACHUnitPaymentPlansByClient(p_ClientID integer)
+RETURNS TABLE (ACHPaymentPlanID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, IsManual boolean, ManualAmount numeric(19,4),
+               StartDate timestamp, EndDate timestamp)
+LANGUAGE sql AS $$
+  SELECT p.ACHPaymentPlanID, p.UnitAccountID, p.TAcctID, p.PostingCodeID, COALESCE(p.IsManual, false), COALESCE(p.ManualAmount, 0), p.StartDate, p.EndDate
+  FROM ACHPaymentPlans p JOIN UnitAccounts ua ON ua.UnitAccountID = p.UnitAccountID
+  WHERE ua.ClientID = p_ClientID AND COALESCE(p.IsActive, true) AND NOT COALESCE(p.IsDeleted, false)
+  ORDER BY p.UnitAccountID, p.ACHPaymentPlanID;
+$$;
+
+-- Statements: "EXEC [GetACHUnitPaymentPlansByUnitAccountID] unitAccountID" -> the account's active automatic payment plans.
+CREATE OR REPLACE FUNCTION GetACHUnitPaymentPlansByUnitAccountID(p_UnitAccountID integer)
+RETURNS TABLE (ACHPaymentPlanID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, IsManual boolean, ManualAmount numeric(19,4),
+               StartDate timestamp, EndDate timestamp)
+LANGUAGE sql AS $$
+  SELECT p.ACHPaymentPlanID, p.UnitAccountID, p.TAcctID, p.PostingCodeID, COALESCE(p.IsManual, false), COALESCE(p.ManualAmount, 0), p.StartDate, p.EndDate
+  FROM ACHPaymentPlans p
+  WHERE p.UnitAccountID = p_UnitAccountID AND COALESCE(p.IsActive, true) AND NOT COALESCE(p.IsDeleted, false)
+  ORDER BY p.ACHPaymentPlanID;
+$$;
+
+-- frmRunStatements (detailed formats): "EXEC [GetStatementARTransactionBalancesByClient] clientID, endDate" -> the client's
+-- accounts' entries up to the date that are still open (the amount not applied), by posting code.
+CREATE OR REPLACE FUNCTION GetStatementARTransactionBalancesByClient(p_ClientID integer, p_EndDate timestamp)
+RETURNS TABLE (ARTransactionID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, PostingDate timestamp, Description varchar,
+               Amount numeric(19,4), OpenAmount numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT x.* FROM (
+    SELECT t.ARTransactionID, t.UnitAccountID, t.TAcctID, t.PostingCodeID, t.PostingDate, t.Description, t.Amount,
+           (t.Amount - sign(t.Amount) * COALESCE((SELECT sum(ap.Amount) FROM AppliedPayments ap
+                                                  WHERE (ap.ARTransChargeID = t.ARTransactionID OR ap.ARTransPaymentID = t.ARTransactionID)
+                                                    AND NOT COALESCE(ap.IsDeleted, false) AND NOT COALESCE(ap.Reversed, false)), 0))::numeric(19,4) AS OpenAmount
+    FROM ARTransactions t
+    WHERE t.ClientID = p_ClientID AND t.PostingDate <= p_EndDate AND NOT COALESCE(t.Reversed, false) AND NOT COALESCE(t.IsDeleted, false)) x
+  WHERE x.OpenAmount <> 0
+  ORDER BY x.UnitAccountID, x.PostingDate, x.ARTransactionID;
+$$;
+
+-- The statement lines of accounts for a period, for each contact the account's statement goes to (its owners and primary
+-- contact; 0 where it has none) and each transaction account: the balance brought forward from before the period's first day
+-- (SortOrder 1), the entries from its first to its last day (SortOrder 2, with the amount still open) and the balance at the
+-- end of its last day (SortOrder 3). With p_LastZero the period starts the day after the last day before its start on which
+-- the account's balance stood at zero.
+CREATE OR REPLACE FUNCTION billing_statement_lines(p_ClientID integer, p_UnitAccountID integer, p_PrevDate timestamp, p_CurDate timestamp, p_LastZero boolean)
+RETURNS TABLE (UnitAccountID integer, ContactID integer, TAcctID integer, TAcctName varchar, "Date" timestamp, Description varchar, Amount numeric(19,4),
+               OpenAmount numeric(19,4), SortOrder integer, DateCreated timestamp, ARTransactionID integer, PostingCodeID integer)
+LANGUAGE sql AS $$
+  WITH t AS (
+    SELECT a.*, sum(a.Amount) OVER (PARTITION BY a.UnitAccountID ORDER BY a.PostingDate, a.ARTransactionID) AS Running
+    FROM ARTransactions a JOIN UnitAccounts ua ON ua.UnitAccountID = a.UnitAccountID
+    WHERE (p_UnitAccountID IS NULL OR a.UnitAccountID = p_UnitAccountID) AND (p_ClientID IS NULL OR ua.ClientID = p_ClientID)
+      AND NOT COALESCE(a.IsDeleted, false) AND a.PostingDate < p_CurDate::date + 1),
+  s AS (
+    SELECT ua.UnitAccountID,
+           CASE WHEN COALESCE(p_LastZero, false)
+                THEN COALESCE((SELECT max(t.PostingDate)::date + 1 FROM t WHERE t.UnitAccountID = ua.UnitAccountID AND t.Running = 0 AND t.PostingDate < p_PrevDate::date),
+                              p_PrevDate::date)
+                ELSE p_PrevDate::date END::timestamp AS StartDate
+    FROM UnitAccounts ua WHERE ua.UnitAccountID IN (SELECT DISTINCT t.UnitAccountID FROM t)),
+  c AS (
+    SELECT s.UnitAccountID, COALESCE(l.ContactID, 0) AS ContactID
+    FROM s LEFT JOIN LinkContactToUnitAccount l ON l.UnitAccountID = s.UnitAccountID AND NOT COALESCE(l.IsDeleted, false)
+         AND (COALESCE(l.IsOwner, false) OR COALESCE(l.IsPrimary, false) OR NOT COALESCE(l.IsOccupant, false))),
+  lines AS (
+    SELECT s.UnitAccountID, t.TAcctID, ta.TAcctName::varchar AS TAcctName, max(s.StartDate) AS "Date", 'Previous Balance'::varchar AS Description,
+           sum(t.Amount) FILTER (WHERE t.PostingDate < s.StartDate) AS Amount, sum(t.Amount) FILTER (WHERE t.PostingDate < s.StartDate) AS OpenAmount,
+           1 AS SortOrder, max(s.StartDate) AS DateCreated, 0 AS ARTransactionID, 0 AS PostingCodeID
+    FROM s JOIN t ON t.UnitAccountID = s.UnitAccountID LEFT JOIN TransactionAccounts ta ON ta.TAcctID = t.TAcctID
+    GROUP BY s.UnitAccountID, t.TAcctID, ta.TAcctName
+    UNION ALL
+    SELECT t.UnitAccountID, t.TAcctID, ta.TAcctName::varchar, t.PostingDate, t.Description, t.Amount,
+           (t.Amount - sign(t.Amount) * COALESCE((SELECT sum(ap.Amount) FROM AppliedPayments ap
+                                                  WHERE (ap.ARTransChargeID = t.ARTransactionID OR ap.ARTransPaymentID = t.ARTransactionID)
+                                                    AND NOT COALESCE(ap.IsDeleted, false) AND NOT COALESCE(ap.Reversed, false)), 0)),
+           2, t.PostingDate, t.ARTransactionID, t.PostingCodeID
+    FROM s JOIN t ON t.UnitAccountID = s.UnitAccountID AND t.PostingDate >= s.StartDate LEFT JOIN TransactionAccounts ta ON ta.TAcctID = t.TAcctID
+    UNION ALL
+    SELECT s.UnitAccountID, t.TAcctID, ta.TAcctName::varchar, p_CurDate, 'Ending Balance'::varchar, sum(t.Amount), sum(t.Amount), 3, p_CurDate, 0, 0
+    FROM s JOIN t ON t.UnitAccountID = s.UnitAccountID LEFT JOIN TransactionAccounts ta ON ta.TAcctID = t.TAcctID
+    GROUP BY s.UnitAccountID, t.TAcctID, ta.TAcctName)
+  SELECT l.UnitAccountID, c.ContactID, l.TAcctID, l.TAcctName, l."Date", l.Description, COALESCE(l.Amount, 0)::numeric(19,4),
+         COALESCE(l.OpenAmount, 0)::numeric(19,4), l.SortOrder, l.DateCreated, l.ARTransactionID, l.PostingCodeID
+  FROM lines l JOIN c ON c.UnitAccountID = l.UnitAccountID
+  ORDER BY 1, 2, 3, 9, 5, 11;
+$$;
+
+-- Statements: "EXEC [GetPeriodStatementData] unitAccountID, prevDate, curDate, useLastZeroBalanceDate" -> the account's lines.
+CREATE OR REPLACE FUNCTION GetPeriodStatementData(p_UnitAccountID integer, p_PrevDate timestamp, p_CurDate timestamp, p_UseLastZeroBalanceDate boolean)
+RETURNS TABLE (UnitAccountID integer, ContactID integer, TAcctID integer, TAcctName varchar, "Date" timestamp, Description varchar, Amount numeric(19,4),
+               OpenAmount numeric(19,4), SortOrder integer, DateCreated timestamp, ARTransactionID integer, PostingCodeID integer)
+LANGUAGE sql AS $$ SELECT * FROM billing_statement_lines(NULL, p_UnitAccountID, p_PrevDate, p_CurDate, p_UseLastZeroBalanceDate) $$;
+
+-- StatementDataLoader: "EXEC GetPeriodStatementDataByClient clientID, start, end" -> every account's lines of the client (the
+-- loader asks for the period in slices, keeping the first slice's opening and the last slice's closing balances).
+CREATE OR REPLACE FUNCTION GetPeriodStatementDataByClient(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp)
+RETURNS TABLE (UnitAccountID integer, ContactID integer, TAcctID integer, TAcctName varchar, "Date" timestamp, Description varchar, Amount numeric(19,4),
+               OpenAmount numeric(19,4), SortOrder integer, DateCreated timestamp, ARTransactionID integer, PostingCodeID integer)
+LANGUAGE sql AS $$ SELECT * FROM billing_statement_lines(p_ClientID, NULL, p_StartDate, p_EndDate, false) $$;
+
+-- frmRunStatements: "EXEC [LoadUnitAccountsForStatementsFromClientByBank] clientID, bankID, 1, includeCurrent, includePrior" ->
+-- the client's accounts (current owners, and prior owners with includePrior) with owner, home and balance, when the client
+-- banks at the bank.
+CREATE OR REPLACE FUNCTION billing_statement_accounts(p_ClientID integer, p_BankID integer, p_IncludeCurrent boolean, p_IncludePrior boolean)
+RETURNS TABLE (UnitAccountID integer, ClientID integer, AccountNumber varchar, DisplayName varchar, LotNumber varchar, UnitNumber varchar,
+               UnitAddress1 varchar, UnitCity varchar, UnitState varchar, UnitZipCode varchar, IsCurrent boolean, Balance numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT ua.UnitAccountID, ua.ClientID, ua.AccountNumber::varchar,
+         (SELECT c.DisplayName::varchar FROM LinkContactToUnitAccount l JOIN Contacts c ON c.ContactID = l.ContactID
+          WHERE l.UnitAccountID = ua.UnitAccountID AND NOT COALESCE(l.IsDeleted, false) ORDER BY l.IsPrimary DESC, c.ContactID LIMIT 1),
+         u.LotNumber::varchar, u.UnitNumber::varchar, u.Address1::varchar, u.City::varchar, u.State::varchar, u.ZipCode::varchar,
+         COALESCE(ua.IsCurrent, true),
+         COALESCE((SELECT sum(t.Amount) FROM ARTransactions t WHERE t.UnitAccountID = ua.UnitAccountID AND NOT COALESCE(t.IsDeleted, false)), 0)::numeric(19,4)
+  FROM UnitAccounts ua LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  WHERE ua.ClientID = p_ClientID AND NOT COALESCE(ua.IsDeleted, false)
+    AND ((COALESCE(ua.IsCurrent, true) AND COALESCE(p_IncludeCurrent, true)) OR (NOT COALESCE(ua.IsCurrent, true) AND COALESCE(p_IncludePrior, false)))
+    AND EXISTS (SELECT 1 FROM Accounts a WHERE a.ClientID = p_ClientID AND a.BankID = p_BankID AND NOT COALESCE(a.IsDeleted, false))
+  ORDER BY ua.AccountNumber;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadUnitAccountsForStatementsFromClientByBank(p_ClientID integer, p_BankID integer, p_One integer,
+                                                                         p_IncludeCurrent boolean, p_IncludePrior boolean)
+RETURNS TABLE (UnitAccountID integer, ClientID integer, AccountNumber varchar, DisplayName varchar, LotNumber varchar, UnitNumber varchar,
+               UnitAddress1 varchar, UnitCity varchar, UnitState varchar, UnitZipCode varchar, IsCurrent boolean, Balance numeric(19,4))
+LANGUAGE sql AS $$ SELECT * FROM billing_statement_accounts(p_ClientID, p_BankID, p_IncludeCurrent, p_IncludePrior) $$;
+
+-- frmRunStatements (limited to balances): the same, with (max, min, endDate): the accounts whose balance at the end date
+-- lies between the minimum and the maximum.
+CREATE OR REPLACE FUNCTION LoadUnitAccountsForStatementsFromClientByBankLimit(p_ClientID integer, p_BankID integer, p_One integer,
+    p_IncludeCurrent boolean, p_IncludePrior boolean, p_Max numeric, p_Min numeric, p_EndDate timestamp)
+RETURNS TABLE (UnitAccountID integer, ClientID integer, AccountNumber varchar, DisplayName varchar, LotNumber varchar, UnitNumber varchar,
+               UnitAddress1 varchar, UnitCity varchar, UnitState varchar, UnitZipCode varchar, IsCurrent boolean, Balance numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT a.UnitAccountID, a.ClientID, a.AccountNumber, a.DisplayName, a.LotNumber, a.UnitNumber, a.UnitAddress1, a.UnitCity, a.UnitState, a.UnitZipCode,
+         a.IsCurrent, b.Balance
+  FROM billing_statement_accounts(p_ClientID, p_BankID, p_IncludeCurrent, p_IncludePrior) a
+  CROSS JOIN LATERAL (SELECT COALESCE(sum(t.Amount), 0)::numeric(19,4) AS Balance FROM ARTransactions t
+                      WHERE t.UnitAccountID = a.UnitAccountID AND t.PostingDate <= p_EndDate AND NOT COALESCE(t.IsDeleted, false)) b
+  WHERE b.Balance BETWEEN p_Min AND p_Max;
+$$;
+
+-- ===================================================================== coupons (bill-ledger)
+
+-- frmRunCoupons, OutputQueuedCoupons: "EXEC [GetCouponEligibleClients] userID" -> the active clients with coupon settings, with
+-- those settings and their statement day and late fee.
+CREATE OR REPLACE FUNCTION GetCouponEligibleClients(p_UserID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, ClientCouponTypeID integer, ClientCouponCode varchar, ClientVendorCode varchar,
+               ClientCouponMailCode integer, BACClientCode varchar, BACClientSuffix varchar, BACIncludeTransAccount boolean, Message1 varchar,
+               Message2 varchar, StatementDay integer, StatementLateDays integer, StatementLateFee numeric(19,4), StatementLateFeeType integer,
+               StatementLateFeePercentage numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT c.ClientID, c.ClientName::varchar, COALESCE(s.ClientCouponTypeID, 0), s.ClientCouponCode, s.ClientVendorCode, COALESCE(s.ClientCouponMailCode, 0),
+         s.BACClientCode, s.BACClientSuffix, COALESCE(s.BACIncludeTransAccount, false), s.Message1, s.Message2, COALESCE(c.StatementDay, 1),
+         COALESCE(c.StatementLateDays, 0), COALESCE(c.StatementLateFee, 0), COALESCE(c.StatementLateFeeType, 0), COALESCE(c.StatementLateFeePercentage, 0)
+  FROM Clients c JOIN LATERAL (SELECT * FROM ClientCouponSettings x WHERE x.ClientID = c.ClientID AND NOT COALESCE(x.IsDeleted, false)
+                               ORDER BY x.ID DESC LIMIT 1) s ON true
+  WHERE NOT COALESCE(c.IsDeleted, false) AND NOT COALESCE(c.InActive, false)
+  ORDER BY c.ClientName;
+$$;
+
+-- frmRunCoupons: "EXEC [GetCouponEligibleBillingRecords]" -> the billing records not ended and not drafted by ACH, that
+-- coupon books are printed for, with the client's statement late days.
+CREATE OR REPLACE FUNCTION GetCouponEligibleBillingRecords()
+RETURNS TABLE (BillingRecordID integer, ClientID integer, Name varchar, Description varchar, Amount numeric(19,4), Frequency integer, PostingDay integer,
+               StartDate timestamp, EndDate timestamp, TAcctID integer, CalcType integer, StatementLateDays integer)
+LANGUAGE sql AS $$
+  SELECT b.BillingRecordID, b.ClientID, b.Name, COALESCE(NULLIF(b.Description, ''), b.Name)::varchar, b.Amount, COALESCE(b.Frequency, 0),
+         COALESCE(b.PostingDay, 1), b.StartDate, b.EndDate, COALESCE(b.TAcctID, 0), COALESCE(b.CalcType, 0), COALESCE(c.StatementLateDays, 0)
+  FROM BillingRecords b JOIN Clients c ON c.ClientID = b.ClientID
+  WHERE NOT COALESCE(b.IsDeleted, false) AND NOT COALESCE(b.ACH, false) AND COALESCE(b.EndDate, 'infinity') >= LOCALTIMESTAMP::date
+  ORDER BY b.ClientID, b.StartDate, b.BillingRecordID;
+$$;
+
+-- ===================================================================== accounting requests (bill-ledger)
+
+-- frmUnitAccountingRequest: "[CreateRefundReversalNotificationLink]" (@ARTransactionID, @EmployeeID, @Type) -> the employee is
+-- linked to the entry to be told when its refund or reversal (of the request's type) is made.
+CREATE OR REPLACE FUNCTION CreateRefundReversalNotificationLink(p_ARTransactionID integer, p_EmployeeID integer, p_Type integer)
+RETURNS integer LANGUAGE sql AS $$
+  INSERT INTO RefundReversalNotificationLinks (ARTransactionID, EmployeeID, Type)
+  SELECT p_ARTransactionID, p_EmployeeID, COALESCE(p_Type, 0)
+  WHERE NOT EXISTS (SELECT 1 FROM RefundReversalNotificationLinks l
+                    WHERE l.ARTransactionID = p_ARTransactionID AND l.EmployeeID = p_EmployeeID AND l.Type = COALESCE(p_Type, 0));
+  SELECT 0;
+$$;
+
+-- ===================================================================== GL reports (089_Reports) (bill-ledger)
+
+-- The client's accounts with their activity in a range: Balance in the account type's own sign (debits less credits on a
+-- debit-positive type, credits less debits otherwise) and how many GL lines made it. p_CC null: all cost centers together
+-- (CostCenterID 0); else only the lines of that cost center (0: lines without one), each row under it.
+CREATE OR REPLACE FUNCTION billing_rpt_balances(p_ClientID integer, p_Start timestamp, p_End timestamp, p_CC integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer, AccountType varchar, ParentID integer,
+               CategoryID integer, CategoryName varchar, DisplayOrder integer, Reserve boolean, CostCenterID integer, CostCenterName varchar,
+               Balance numeric(19,4), TransactionCount integer)
+LANGUAGE sql AS $$
+  SELECT a.AccountID, a.AccountNumber::varchar, a.AccountName::varchar, a.AccountTypeID, t.AccountType::varchar, COALESCE(a.ParentID, 0),
+         COALESCE(a.AcctCategoryID, 0), c.CategoryName::varchar, COALESCE(a.DisplayOrder, 0), COALESCE(a.Reserve, false),
+         COALESCE(p_CC, 0), cc.CostCenterName::varchar,
+         (COALESCE(sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END), 0) * CASE WHEN COALESCE(t.DebitPositive, true) THEN 1 ELSE -1 END)::numeric(19,4),
+         count(g.GLID)::integer
+  FROM Accounts a LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+  LEFT JOIN AccountCategories c ON c.AcctCategoryID = a.AcctCategoryID
+  LEFT JOIN CostCenters cc ON cc.CostCenterID = p_CC
+  LEFT JOIN GeneralLedger g ON g.AccountID = a.AccountID AND NOT COALESCE(g.IsDeleted, false)
+       AND g.PostingDate >= p_Start AND g.PostingDate <= p_End AND (p_CC IS NULL OR COALESCE(g.CostCenterID, 0) = p_CC)
+  WHERE a.ClientID = p_ClientID AND NOT COALESCE(a.IsDeleted, false)
+  GROUP BY a.AccountID, t.AccountType, t.DebitPositive, c.CategoryName, cc.CostCenterName
+  ORDER BY c.CategoryName, a.AccountNumber;
+$$;
+
+-- Income statements, budget comparisons: "EXEC [LoadReportingAccountBalancesByRange] clientID, start, end".
+CREATE OR REPLACE FUNCTION LoadReportingAccountBalancesByRange(p_ClientID integer, p_Start timestamp, p_End timestamp)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer, AccountType varchar, ParentID integer,
+               CategoryID integer, CategoryName varchar, DisplayOrder integer, Reserve boolean, CostCenterID integer, CostCenterName varchar,
+               Balance numeric(19,4), TransactionCount integer)
+LANGUAGE sql AS $$ SELECT * FROM billing_rpt_balances(p_ClientID, p_Start, p_End, NULL) $$;
+
+-- Income statement and budget comparisons by cost center: "EXEC [LoadReportingAccountBalancesByRangeCC] clientID, start, end,
+-- costCenterID" (0: every cost center together).
+CREATE OR REPLACE FUNCTION LoadReportingAccountBalancesByRangeCC(p_ClientID integer, p_Start timestamp, p_End timestamp, p_CostCenterID integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer, AccountType varchar, ParentID integer,
+               CategoryID integer, CategoryName varchar, DisplayOrder integer, Reserve boolean, CostCenterID integer, CostCenterName varchar,
+               Balance numeric(19,4), TransactionCount integer)
+LANGUAGE sql AS $$ SELECT * FROM billing_rpt_balances(p_ClientID, p_Start, p_End, NULLIF(p_CostCenterID, 0)) $$;
+
+-- IncomeStatement (one cost center at a time): "EXEC [LoadReportingCCAccountBalancesByRange] clientID, start, end, costCenterID"
+-- (0: the lines without a cost center).
+CREATE OR REPLACE FUNCTION LoadReportingCCAccountBalancesByRange(p_ClientID integer, p_Start timestamp, p_End timestamp, p_CostCenterID integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer, AccountType varchar, ParentID integer,
+               CategoryID integer, CategoryName varchar, DisplayOrder integer, Reserve boolean, CostCenterID integer, CostCenterName varchar,
+               Balance numeric(19,4), TransactionCount integer)
+LANGUAGE sql AS $$ SELECT * FROM billing_rpt_balances(p_ClientID, p_Start, p_End, COALESCE(p_CostCenterID, 0)) $$;
+
+-- The client's budget of a year (its approved one first, else the latest): per account (and cost center with p_CC not
+-- null; 0 every cost center) the amount budgeted in the fiscal months from .. to (0-11).
+CREATE OR REPLACE FUNCTION billing_rpt_budget(p_ClientID integer, p_Year integer, p_FromMonth integer, p_ToMonth integer, p_CC integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, CategoryName varchar, CostCenterID integer,
+               BudgetedAmount numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT a.AccountID, a.AccountNumber::varchar, a.AccountName::varchar, t.AccountType::varchar, c.CategoryName::varchar, COALESCE(p_CC, 0),
+         COALESCE(sum(bi.Amount), 0)::numeric(19,4)
+  FROM (SELECT b.BudgetID FROM Budgets b WHERE b.ClientID = p_ClientID AND b.Year = p_Year AND NOT COALESCE(b.IsDeleted, false)
+        ORDER BY COALESCE(b.Approved, false) DESC, b.BudgetID DESC LIMIT 1) bud
+  JOIN BudgetLines bl ON bl.BudgetID = bud.BudgetID AND NOT COALESCE(bl.IsDeleted, false)
+       AND (COALESCE(p_CC, 0) = 0 OR COALESCE(bl.CostCenterID, 0) = p_CC)
+  JOIN BudgetItems bi ON bi.BudgetLineID = bl.BudgetLineID AND NOT COALESCE(bi.IsDeleted, false) AND bi.Month BETWEEN p_FromMonth AND p_ToMonth
+  JOIN Accounts a ON a.AccountID = bl.AccountID
+  LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID LEFT JOIN AccountCategories c ON c.AcctCategoryID = a.AcctCategoryID
+  GROUP BY a.AccountID, t.AccountType, c.CategoryName
+  ORDER BY c.CategoryName, a.AccountNumber;
+$$;
+
+-- Budget comparisons: "EXEC [LoadReportingAccountBudgetedByRange] clientID, year, fromMonth, toMonth".
+CREATE OR REPLACE FUNCTION LoadReportingAccountBudgetedByRange(p_ClientID integer, p_Year integer, p_FromMonth integer, p_ToMonth integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, CategoryName varchar, CostCenterID integer,
+               BudgetedAmount numeric(19,4))
+LANGUAGE sql AS $$ SELECT * FROM billing_rpt_budget(p_ClientID, p_Year, p_FromMonth, p_ToMonth, NULL) $$;
+
+-- Budget comparisons: "EXEC [LoadReportingAnnualBudget] clientID, year" -> the whole year's budget per account.
+CREATE OR REPLACE FUNCTION LoadReportingAnnualBudget(p_ClientID integer, p_Year integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, CategoryName varchar, CostCenterID integer,
+               BudgetedAmount numeric(19,4))
+LANGUAGE sql AS $$ SELECT * FROM billing_rpt_budget(p_ClientID, p_Year, 0, 11, NULL) $$;
+
+-- By cost center: "EXEC [LoadReportingAnnualBudgetCC] clientID, year, costCenterID" (0: every cost center).
+CREATE OR REPLACE FUNCTION LoadReportingAnnualBudgetCC(p_ClientID integer, p_Year integer, p_CostCenterID integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, CategoryName varchar, CostCenterID integer,
+               BudgetedAmount numeric(19,4))
+LANGUAGE sql AS $$ SELECT * FROM billing_rpt_budget(p_ClientID, p_Year, 0, 11, COALESCE(p_CostCenterID, 0)) $$;
+
+-- Cash flow statements: an account's balance before the range, its debits and credits in it and its balance at the end
+-- (debits less credits); p_CC not null: only that cost center's lines (0: those without one).
+CREATE OR REPLACE FUNCTION billing_rpt_cashflow(p_ClientID integer, p_AccountID integer, p_Start timestamp, p_End timestamp, p_CC integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, CostCenterID integer, BeginningBalance numeric(19,4),
+               DebitAmount numeric(19,4), CreditAmount numeric(19,4), EndingBalance numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT a.AccountID, a.AccountNumber::varchar, a.AccountName::varchar, COALESCE(p_CC, 0),
+         COALESCE(sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END) FILTER (WHERE g.PostingDate < p_Start), 0)::numeric(19,4),
+         COALESCE(sum(g.Amount) FILTER (WHERE g.Debit AND g.PostingDate >= p_Start), 0)::numeric(19,4),
+         COALESCE(sum(g.Amount) FILTER (WHERE NOT g.Debit AND g.PostingDate >= p_Start), 0)::numeric(19,4),
+         COALESCE(sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END), 0)::numeric(19,4)
+  FROM Accounts a LEFT JOIN GeneralLedger g ON g.AccountID = a.AccountID AND NOT COALESCE(g.IsDeleted, false) AND g.PostingDate <= p_End
+       AND (p_CC IS NULL OR COALESCE(g.CostCenterID, 0) = p_CC)
+  WHERE a.AccountID = p_AccountID AND (COALESCE(p_ClientID, 0) = 0 OR a.ClientID = p_ClientID)
+  GROUP BY a.AccountID;
+$$;
+
+-- CashFlowStatement: "[GetCashFlowAccountBalances]" (@ClientID, @AccountID, @StartDate, @EndDate).
+CREATE OR REPLACE FUNCTION GetCashFlowAccountBalances(p_ClientID integer, p_AccountID integer, p_StartDate timestamp, p_EndDate timestamp)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, CostCenterID integer, BeginningBalance numeric(19,4),
+               DebitAmount numeric(19,4), CreditAmount numeric(19,4), EndingBalance numeric(19,4))
+LANGUAGE sql AS $$ SELECT * FROM billing_rpt_cashflow(p_ClientID, p_AccountID, p_StartDate, p_EndDate, NULL) $$;
+
+-- CashFlowStatementCC: "[GetCashFlowAccountBalancesByCC]" (@ClientID, @AccountID, @StartDate, @EndDate, @CostCenterID).
+CREATE OR REPLACE FUNCTION GetCashFlowAccountBalancesByCC(p_ClientID integer, p_AccountID integer, p_StartDate timestamp, p_EndDate timestamp,
+                                                          p_CostCenterID integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, CostCenterID integer, BeginningBalance numeric(19,4),
+               DebitAmount numeric(19,4), CreditAmount numeric(19,4), EndingBalance numeric(19,4))
+LANGUAGE sql AS $$ SELECT * FROM billing_rpt_cashflow(p_ClientID, p_AccountID, p_StartDate, p_EndDate, COALESCE(p_CostCenterID, 0)) $$;
+
+-- Reserve statements: the client's reserve accounts with their balance at the fiscal year's start (BeginBalance), what was put
+-- in (YTDAllocation: debits) and taken out (YTDDisbursement: credits) since, and the balance at the date; p_CC as above.
+CREATE OR REPLACE FUNCTION billing_rpt_reserve(p_ClientID integer, p_AsOf timestamp, p_CC integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, BeginBalance numeric(19,4), YTDAllocation numeric(19,4),
+               YTDDisbursement numeric(19,4), Balance numeric(19,4))
+LANGUAGE sql AS $$
+  WITH fy AS (
+    SELECT make_timestamp(EXTRACT(year FROM p_AsOf)::integer - CASE WHEN EXTRACT(month FROM p_AsOf) < COALESCE(NULLIF(c.FYStartMonth, 0), 1) THEN 1 ELSE 0 END,
+                          COALESCE(NULLIF(c.FYStartMonth, 0), 1), 1, 0, 0, 0) AS FYStart
+    FROM Clients c WHERE c.ClientID = p_ClientID)
+  SELECT a.AccountID, a.AccountNumber::varchar, a.AccountName::varchar,
+         COALESCE(sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END) FILTER (WHERE g.PostingDate < fy.FYStart), 0)::numeric(19,4),
+         COALESCE(sum(g.Amount) FILTER (WHERE g.Debit AND g.PostingDate >= fy.FYStart), 0)::numeric(19,4),
+         COALESCE(sum(g.Amount) FILTER (WHERE NOT g.Debit AND g.PostingDate >= fy.FYStart), 0)::numeric(19,4),
+         COALESCE(sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END), 0)::numeric(19,4)
+  FROM fy CROSS JOIN Accounts a
+  LEFT JOIN GeneralLedger g ON g.AccountID = a.AccountID AND NOT COALESCE(g.IsDeleted, false) AND g.PostingDate <= p_AsOf
+       AND (p_CC IS NULL OR COALESCE(g.CostCenterID, 0) = p_CC)
+  WHERE a.ClientID = p_ClientID AND COALESCE(a.Reserve, false) AND NOT COALESCE(a.IsDeleted, false)
+  GROUP BY a.AccountID ORDER BY a.AccountNumber;
+$$;
+
+-- The same accounts' allocations and disbursements in a period.
+CREATE OR REPLACE FUNCTION billing_rpt_reserve_period(p_ClientID integer, p_Start timestamp, p_End timestamp, p_CC integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, PeriodAllocation numeric(19,4), PeriodDisbursement numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT a.AccountID, a.AccountNumber::varchar, a.AccountName::varchar,
+         COALESCE(sum(g.Amount) FILTER (WHERE g.Debit), 0)::numeric(19,4), COALESCE(sum(g.Amount) FILTER (WHERE NOT g.Debit), 0)::numeric(19,4)
+  FROM Accounts a
+  LEFT JOIN GeneralLedger g ON g.AccountID = a.AccountID AND NOT COALESCE(g.IsDeleted, false) AND g.PostingDate >= p_Start AND g.PostingDate <= p_End
+       AND (p_CC IS NULL OR COALESCE(g.CostCenterID, 0) = p_CC)
+  WHERE a.ClientID = p_ClientID AND COALESCE(a.Reserve, false) AND NOT COALESCE(a.IsDeleted, false)
+  GROUP BY a.AccountID ORDER BY a.AccountNumber;
+$$;
+
+-- ReserveStatement: "EXEC [GetReportingReserveStatementData] clientID, asOf" and "...ByPeriod clientID, start, end";
+-- ReserveStatementCC: the same with the cost center last.
+CREATE OR REPLACE FUNCTION GetReportingReserveStatementData(p_ClientID integer, p_AsOf timestamp)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, BeginBalance numeric(19,4), YTDAllocation numeric(19,4),
+               YTDDisbursement numeric(19,4), Balance numeric(19,4))
+LANGUAGE sql AS $$ SELECT * FROM billing_rpt_reserve(p_ClientID, p_AsOf, NULL) $$;
+
+CREATE OR REPLACE FUNCTION GetReportingReserveStatementDataCC(p_ClientID integer, p_AsOf timestamp, p_CostCenterID integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, BeginBalance numeric(19,4), YTDAllocation numeric(19,4),
+               YTDDisbursement numeric(19,4), Balance numeric(19,4))
+LANGUAGE sql AS $$ SELECT * FROM billing_rpt_reserve(p_ClientID, p_AsOf, COALESCE(p_CostCenterID, 0)) $$;
+
+CREATE OR REPLACE FUNCTION GetReportingReserveStatementDataByPeriod(p_ClientID integer, p_Start timestamp, p_End timestamp)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, PeriodAllocation numeric(19,4), PeriodDisbursement numeric(19,4))
+LANGUAGE sql AS $$ SELECT * FROM billing_rpt_reserve_period(p_ClientID, p_Start, p_End, NULL) $$;
+
+CREATE OR REPLACE FUNCTION GetReportingReserveStatementDataByPeriodCC(p_ClientID integer, p_Start timestamp, p_End timestamp, p_CostCenterID integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, PeriodAllocation numeric(19,4), PeriodDisbursement numeric(19,4))
+LANGUAGE sql AS $$ SELECT * FROM billing_rpt_reserve_period(p_ClientID, p_Start, p_End, COALESCE(p_CostCenterID, 0)) $$;
+
+-- CashStatement: "[RPT_CashStatement]" (@AccountID, @StartDate, @EndDate) -> two result sets, each handed over as a cursor: the
+-- account's GL lines in the range (with the check number of the payment that made a line), and its balance before the range
+-- (BeginBalance, debits less credits).
+CREATE OR REPLACE FUNCTION RPT_CashStatement(p_AccountID integer, p_StartDate timestamp, p_EndDate timestamp)
+RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+BEGIN
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'rpt_cashstatement_lines') THEN EXECUTE 'CLOSE rpt_cashstatement_lines'; END IF;
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'rpt_cashstatement_begin') THEN EXECUTE 'CLOSE rpt_cashstatement_begin'; END IF;
+  EXECUTE format('DECLARE rpt_cashstatement_lines CURSOR WITH HOLD FOR
+    SELECT g.GLID, g.TransactionID, g.PostingDate, g.Description, g.Amount, g.Debit, COALESCE(g.Source, 0) AS Source,
+           (SELECT p.CheckNumber FROM Payments p WHERE p.GLTransactionID = g.TransactionID AND NOT COALESCE(p.IsDeleted, false) LIMIT 1) AS CheckNumber
+    FROM GeneralLedger g
+    WHERE g.AccountID = %s AND NOT COALESCE(g.IsDeleted, false) AND g.PostingDate >= %L AND g.PostingDate <= %L
+    ORDER BY g.PostingDate, g.GLID', COALESCE(p_AccountID, 0), p_StartDate, p_EndDate);
+  EXECUTE format('DECLARE rpt_cashstatement_begin CURSOR WITH HOLD FOR
+    SELECT COALESCE(sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END), 0)::numeric(19,4) AS BeginBalance
+    FROM GeneralLedger g WHERE g.AccountID = %s AND NOT COALESCE(g.IsDeleted, false) AND g.PostingDate < %L', COALESCE(p_AccountID, 0), p_StartDate);
+  RETURN NEXT 'rpt_cashstatement_lines';
+  RETURN NEXT 'rpt_cashstatement_begin';
+END $$;

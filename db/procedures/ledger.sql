@@ -1115,3 +1115,263 @@ LANGUAGE sql STABLE AS $$
   GROUP BY a.AccountID, t.AccountTypeID, cat.AcctCategoryID, cat.CategoryName
   ORDER BY a.DisplayOrder, a.AccountNumber
 $$;
+
+-- ===================================================================== journal entries, GL viewer, batches (bill-ledger)
+
+-- frmJournalEntryDX (saving a recurring entry): "EXEC DeletePendingGLActions settingID" -> the setting's dates not yet
+-- posted are taken away before they are written again.
+CREATE OR REPLACE FUNCTION DeletePendingGLActions(p_SettingID integer)
+RETURNS integer LANGUAGE sql AS $$
+  DELETE FROM PendingGLActions WHERE SettingID = p_SettingID AND NOT Processed;
+  SELECT 0;
+$$;
+
+-- frmJournalEntryDX: "EXEC AddPendingGLAction 0, settingID, date" -> a date the recurring entry is to post on.
+CREATE OR REPLACE FUNCTION AddPendingGLAction(p_ActionType integer, p_SettingID integer, p_ActionDate timestamp)
+RETURNS integer LANGUAGE sql AS $$
+  INSERT INTO PendingGLActions (ActionType, SettingID, ActionDate) VALUES (COALESCE(p_ActionType, 0), p_SettingID, p_ActionDate) RETURNING ActionID;
+$$;
+
+-- frmBatchViewer (after reversing a batch): "EXEC CleanUpSameDayReversalApplications" -> applications of payments to
+-- charges where either entry was reversed on the day it was posted are taken back (flagged deleted).
+CREATE OR REPLACE FUNCTION CleanUpSameDayReversalApplications()
+RETURNS integer LANGUAGE sql AS $$
+  UPDATE AppliedPayments ap SET IsDeleted = true, LastModified = LOCALTIMESTAMP
+  WHERE NOT COALESCE(ap.IsDeleted, false)
+    AND EXISTS (SELECT 1 FROM ARTransactions t JOIN ARTransactions r ON r.ARTransactionID = t.ReversalID
+                WHERE t.ARTransactionID IN (ap.ARTransChargeID, ap.ARTransPaymentID) AND COALESCE(t.Reversed, false)
+                  AND r.PostingDate::date = t.PostingDate::date);
+  SELECT 0;
+$$;
+
+-- frmGLViewer: "EXEC GetARCheckInfoFromGLTransactionID glTransactionID" -> the AR entries of the GL transaction with their
+-- check images (DocumentID, 0 where there is none).
+CREATE OR REPLACE FUNCTION GetARCheckInfoFromGLTransactionID(p_GLTransactionID integer)
+RETURNS TABLE (ARTransactionID integer, DocumentID integer)
+LANGUAGE sql AS $$
+  SELECT t.ARTransactionID, COALESCE(l.DocumentID, 0)
+  FROM ARTransactions t LEFT JOIN LinkARTransactionToLockboxDocument l ON l.ARTransactionID = t.ARTransactionID AND l.DocType = 0 AND NOT COALESCE(l.IsDeleted, false)
+  WHERE t.GLTransactionID = p_GLTransactionID ORDER BY t.ARTransactionID;
+$$;
+
+-- GL_Viewer (opening the AP side of a GL line): "EXEC LoadAPTransactionsFromGL glTransactionID" -> the invoices (APType 0)
+-- and payments (APType 1) posted by the GL transaction.
+CREATE OR REPLACE FUNCTION LoadAPTransactionsFromGL(p_GLTransactionID integer)
+RETURNS TABLE (ID integer, APType integer, Number varchar, TransactionDate timestamp, Amount numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT i.InvoiceID, 0, i.InvoiceNumber::varchar, i.InvoiceDate, i.Amount FROM Invoices i
+  WHERE (i.GLTransactionID = p_GLTransactionID OR i.VoidGLTransactionID = p_GLTransactionID) AND NOT COALESCE(i.IsDeleted, false)
+  UNION ALL
+  SELECT p.PaymentID, 1, p.CheckNumber::varchar, p.PaymentDate, p.Amount FROM Payments p
+  WHERE (p.GLTransactionID = p_GLTransactionID OR p.VoidGLTransactionID = p_GLTransactionID) AND NOT COALESCE(p.IsDeleted, false)
+  ORDER BY 2, 1;
+$$;
+
+-- ===================================================================== chart of accounts (bill-ledger)
+
+-- frmMasterChartOfAccounts, frmChartofAccounts (propagating accounts): "EXEC PropagateAccount clientID, accountID, userID" ->
+-- the account is copied into the client's chart unless the client holds an account of that number.
+CREATE OR REPLACE FUNCTION PropagateAccount(p_ClientID integer, p_AccountID integer, p_UserID integer)
+RETURNS integer LANGUAGE sql AS $$
+  INSERT INTO Accounts (ClientID, AccountNumber, AccountName, AccountTypeID, AcctCategoryID, DisplayOrder, Description, Reserve, Inactive, CreatedBy)
+  SELECT p_ClientID, s.AccountNumber, s.AccountName, s.AccountTypeID, s.AcctCategoryID, s.DisplayOrder, s.Description, s.Reserve, s.Inactive, p_UserID
+  FROM Accounts s WHERE s.AccountID = p_AccountID AND s.ClientID <> p_ClientID
+    AND NOT EXISTS (SELECT 1 FROM Accounts t WHERE t.ClientID = p_ClientID AND t.AccountNumber = s.AccountNumber AND NOT t.IsDeleted);
+  SELECT 0;
+$$;
+
+-- ===================================================================== bank reconciliation (bill-ledger)
+
+-- frmPriorReconReports: "EXEC GetReconciliationReports accountID, reportType" -> the saved reports of the kind for the bank
+-- account (its date, kind and HTML).
+CREATE OR REPLACE FUNCTION GetReconciliationReports(p_AccountID integer, p_ReportType integer)
+RETURNS TABLE (ReportID integer, ReportDate timestamp, ReportType integer, RefID integer, HTML varchar)
+LANGUAGE sql AS $$
+  SELECT r.ReportID, r.ReportDate, r.ReportType, r.RefID, r.HTML FROM Reports r
+  WHERE r.RefID = p_AccountID AND r.ReportType = p_ReportType AND NOT COALESCE(r.IsDeleted, false)
+  ORDER BY r.ReportDate DESC, r.ReportID DESC;
+$$;
+
+-- frmReconciliation: "EXEC [LoadReconciliationDepositSlips] accountID" -> the bank account's deposit slips with their total.
+CREATE OR REPLACE FUNCTION LoadReconciliationDepositSlips(p_AccountID integer)
+RETURNS TABLE (DepositID integer, DepositDate timestamp, OpenDate timestamp, Amount numeric(19,4), IsOpen boolean, Description varchar)
+LANGUAGE sql AS $$
+  SELECT d.DepositID, d.DepositDate, COALESCE(d.OpenDate, d.DateCreated, d.DepositDate),
+         COALESCE((SELECT sum(i.Amount) FROM DepositItems i WHERE i.DepositID = d.DepositID AND NOT COALESCE(i.IsDeleted, false)), 0),
+         COALESCE(d.IsOpen, NOT COALESCE(d.IsClosed, false)), ''::varchar
+  FROM Deposits d WHERE COALESCE(d.AccountID, d.BankAccountID) = p_AccountID AND NOT COALESCE(d.IsDeleted, false)
+  ORDER BY d.DepositDate, d.DepositID;
+$$;
+
+-- ===================================================================== banking (bill-ledger)
+
+-- frmBankManagement (pre-notes and NACHA files): "EXEC GetACHClientsPerBank bankID" -> the clients with active recurring
+-- automatic payment plans drafted through the bank, with their EIN, ACH company ID, bank account number and plan count.
+CREATE OR REPLACE FUNCTION GetACHClientsPerBank(p_BankID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, EIN varchar, ACHDescription varchar, ACHCompanyID varchar, BankAccountNumber varchar,
+               FromWeb boolean, ACHCount integer)
+LANGUAGE sql AS $$
+  SELECT p.ClientID, p.ClientName, p.EIN, p.ACHDescription, p.ACHCompanyID,
+         (SELECT a.BankAccountNumber::varchar FROM Accounts a WHERE a.ClientID = p.ClientID AND a.BankID = p_BankID AND NOT COALESCE(a.IsDeleted, false)
+          ORDER BY COALESCE(a.ACHAccount, false) DESC, a.AccountID LIMIT 1),
+         COALESCE(p.FromWeb, false), count(*)::integer
+  FROM ach_plans(p_BankID, NULL, 0) p
+  GROUP BY p.ClientID, p.ClientName, p.EIN, p.ACHDescription, p.ACHCompanyID, COALESCE(p.FromWeb, false)
+  ORDER BY p.ClientID, COALESCE(p.FromWeb, false);
+$$;
+
+-- frmBankManagement (the bank's lockbox checks from its service): "FindAndUpdateQUAVENOLockboxCheckID" (@AccountNumber, @Amount,
+-- @PostingDate, @QUAVENOLockboxCheckID, @Updated out) -> the account's payment of that amount posted that day, not yet linked
+-- to a check, is linked to the check; Updated says whether one was.
+CREATE OR REPLACE FUNCTION FindAndUpdateQUAVENOLockboxCheckID(p_AccountNumber varchar, p_Amount numeric, p_PostingDate timestamp,
+                                                              p_QUAVENOLockboxCheckID integer, OUT Updated boolean)
+LANGUAGE plpgsql AS $$
+DECLARE v_ID integer;
+BEGIN
+  SELECT t.ARTransactionID INTO v_ID FROM ARTransactions t JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID
+  WHERE ua.AccountNumber = p_AccountNumber AND t.Amount = p_Amount AND t.PostingDate::date = p_PostingDate::date
+    AND COALESCE(t.LockboxRecordID, 0) = 0 AND NOT COALESCE(t.Reversed, false) AND NOT COALESCE(t.IsDeleted, false)
+  ORDER BY t.ARTransactionID LIMIT 1;
+  IF v_ID IS NOT NULL THEN
+    UPDATE ARTransactions SET LockboxRecordID = p_QUAVENOLockboxCheckID WHERE ARTransactionID = v_ID;
+  END IF;
+  Updated := v_ID IS NOT NULL;
+END $$;
+
+-- frmBankManagement (account ID report): "EXEC [MP_GetCSIReportData] bankID" -> the bank accounts held at the bank, by client.
+CREATE OR REPLACE FUNCTION MP_GetCSIReportData(p_BankID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, AccountID integer, AccountNumber varchar, AccountName varchar, BankAccountNumber varchar)
+LANGUAGE sql AS $$
+  SELECT c.ClientID, c.ClientName::varchar, a.AccountID, a.AccountNumber::varchar, a.AccountName::varchar, a.BankAccountNumber::varchar
+  FROM Accounts a JOIN Clients c ON c.ClientID = a.ClientID AND NOT COALESCE(c.IsDeleted, false)
+  WHERE a.BankID = p_BankID AND NOT COALESCE(a.IsDeleted, false)
+  ORDER BY c.ClientName, a.AccountNumber;
+$$;
+
+-- frmChangeCorpClientAccountingInfo: "EXEC GetSigCount checkSettingID" (scalar; 0: the default setting) -> how many signatures
+-- the check setting prints.
+CREATE OR REPLACE FUNCTION GetSigCount(p_CheckSettingID integer)
+RETURNS integer LANGUAGE sql AS $$
+  SELECT COALESCE((SELECT (CASE WHEN COALESCE(s.UpperSig, false) OR COALESCE(s.UpperSigLine, false) THEN 1 ELSE 0 END
+                           + CASE WHEN COALESCE(s.LowerSig, false) OR COALESCE(s.LowerSigLine, false) THEN 1 ELSE 0 END)
+                   FROM CheckSettings s
+                   WHERE NOT COALESCE(s.IsDeleted, false) AND (s.CheckSettingID = p_CheckSettingID OR (COALESCE(p_CheckSettingID, 0) = 0 AND COALESCE(s.IsDefault, false)))
+                   ORDER BY s.CheckSettingID LIMIT 1), 0);
+$$;
+
+-- ===================================================================== transferring entries between transaction accounts (bill-ledger)
+
+-- frmTransferTransactions: "EXEC [LoadDelinquentARTransactions] arTransactionID" -> the other entries of the entry's delinquency.
+CREATE OR REPLACE FUNCTION LoadDelinquentARTransactions(p_ARTransactionID integer)
+RETURNS TABLE (ARTransactionID integer, DelinquencyID integer, Amount numeric(19,4), PostingDate timestamp)
+LANGUAGE sql AS $$
+  SELECT t.ARTransactionID, t.DelinquencyID, t.Amount, t.PostingDate FROM ARTransactions t
+  JOIN ARTransactions s ON s.ARTransactionID = p_ARTransactionID AND s.DelinquencyID > 0
+  WHERE t.DelinquencyID = s.DelinquencyID AND t.UnitAccountID = s.UnitAccountID AND NOT COALESCE(t.IsDeleted, false)
+  ORDER BY t.ARTransactionID;
+$$;
+
+-- frmTransferTransactions: "[TransferARTransactionTAcct]" (@ArtID, @TAcctID, @UserID) -> the entry moves to the transaction account;
+-- the applications of payments it was part of are reversed (as the form warns).
+CREATE OR REPLACE FUNCTION TransferARTransactionTAcct(p_ARTransactionID integer, p_TAcctID integer, p_UserID integer)
+RETURNS integer LANGUAGE sql AS $$
+  UPDATE AppliedPayments SET Reversed = true, ReversalDate = LOCALTIMESTAMP, ModifiedBy = p_UserID, LastModified = LOCALTIMESTAMP
+  WHERE (ARTransChargeID = p_ARTransactionID OR ARTransPaymentID = p_ARTransactionID) AND NOT COALESCE(Reversed, false) AND NOT COALESCE(IsDeleted, false);
+  UPDATE ARTransactions SET TAcctID = p_TAcctID, ModifiedBy = p_UserID, LastModified = LOCALTIMESTAMP WHERE ARTransactionID = p_ARTransactionID;
+  SELECT 0;
+$$;
+
+-- ===================================================================== corporate accounting (bill-ledger)
+
+-- frmBillingItem: "[LoadTimeTypes]" -> the kinds of time billed, with their rates.
+CREATE OR REPLACE FUNCTION LoadTimeTypes()
+RETURNS TABLE (TimeTypeID integer, Name varchar, Rate numeric(19,4), Billable boolean, Description varchar)
+LANGUAGE sql AS $$
+  SELECT t.TimeTypeID, t.Name, COALESCE(t.Rate, 0), COALESCE(t.Billable, false), t.Description FROM TimeTypes t
+  WHERE NOT COALESCE(t.IsDeleted, false) ORDER BY t.Name;
+$$;
+
+-- frmMCBBillingRecord: "EXEC [MCB_LoadClientMCBLinks] billingRecordID" -> the clients the corporate billing record bills: those
+-- with a live billing item of its billing type.
+CREATE OR REPLACE FUNCTION MCB_LoadClientMCBLinks(p_BillingRecordID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar)
+LANGUAGE sql AS $$
+  SELECT c.ClientID, c.ClientName::varchar FROM Clients c
+  WHERE NOT COALESCE(c.IsDeleted, false)
+    AND EXISTS (SELECT 1 FROM MCBBillingRecords r JOIN MCBBillingItems i ON i.BillingTypeID = r.BillingTypeID AND NOT COALESCE(i.IsDeleted, false)
+                WHERE r.BillingRecordID = p_BillingRecordID AND i.ClientID = c.ClientID)
+  ORDER BY c.ClientName;
+$$;
+
+-- frmMCBTransactionAccount, the corporate accounting client dashboard: "EXEC [MCB_LoadUnitTransactionAccountSummary] clientID" ->
+-- the corporate transaction accounts linked to the client with the client's balance in each (the management company's AR
+-- entries for a client stand under the account -ClientID).
+CREATE OR REPLACE FUNCTION MCB_LoadUnitTransactionAccountSummary(p_ClientID integer)
+RETURNS TABLE (TAcctID integer, TAcctName varchar, IsDefault boolean, Balance numeric(19,4), HasException boolean)
+LANGUAGE sql AS $$
+  SELECT t.TAcctID, t.TAcctName::varchar, COALESCE(l.IsDefault, false),
+         COALESCE((SELECT sum(a.Amount) FROM ARTransactions a WHERE a.UnitAccountID = -p_ClientID AND a.TAcctID = t.TAcctID
+                   AND NOT COALESCE(a.IsDeleted, false)), 0)::numeric(19,4),
+         false
+  FROM TransactionAccounts t JOIN LinkClientToTransactionAccount l ON l.TAcctID = t.TAcctID AND l.ClientID = p_ClientID AND NOT COALESCE(l.IsDeleted, false)
+  WHERE COALESCE(t.IsCorpAcctTA, false) AND NOT COALESCE(t.IsDeleted, false)
+  ORDER BY COALESCE(l.IsDefault, false) DESC, t.TAcctName;
+$$;
+
+-- frmMCBTransactionAccount: "EXEC [MCB_LoadClientTransactionAccountDetails] clientID, tacctID" -> the management company's AR
+-- entries for the client in the account, each with its posting code and the invoice (RefundInvoiceID) and payment of it.
+CREATE OR REPLACE FUNCTION MCB_LoadClientTransactionAccountDetails(p_ClientID integer, p_TAcctID integer)
+RETURNS TABLE (ARTransactionID integer, PostingDate timestamp, PostingCodeID integer, Amount numeric(19,4), Description varchar,
+               UnitAccountID integer, TAcctID integer, ClientID integer, GLTransactionID integer, PaymentType integer, RefNumber varchar,
+               Source integer, BatchID integer, SplitLinkID integer, Reversed boolean, ReversalID integer, ChangedID integer,
+               ShowReversal boolean, Refund boolean, RefundInvoiceID integer, ARBasis integer, ACH boolean, ACHDefID integer,
+               InterestApplied boolean, IsInterest boolean, SupportingText text, CCID integer, InDispute boolean, DelinquencyID integer,
+               AppliedAmount numeric(19,4), PartialCreditReversal boolean, PartialReversalID integer, PartiallyReversed boolean,
+               LockboxRecordID integer, QUAVENOLockboxType integer, PostingCode varchar, PostingCodeType integer, DateCreated timestamp,
+               InvoiceNumber varchar, InvoiceDateCreated timestamp, IsInvoiceRefund boolean, IsInvoiceVoided boolean, InvoicePaymentType integer,
+               PaymentID integer, CheckNumber varchar, IsPaymentVoided boolean)
+LANGUAGE sql AS $$
+  SELECT d.ARTransactionID, d.PostingDate, d.PostingCodeID, d.Amount, d.Description, d.UnitAccountID, d.TAcctID, d.ClientID, d.GLTransactionID,
+         d.PaymentType, d.RefNumber, d.Source, d.BatchID, d.SplitLinkID, d.Reversed, d.ReversalID, d.ChangedID, d.ShowReversal, d.Refund,
+         d.RefundInvoiceID, d.ARBasis, d.ACH, d.ACHDefID, d.InterestApplied, d.IsInterest, d.SupportingText, d.CCID, d.InDispute, d.DelinquencyID,
+         d.AppliedAmount, d.PartialCreditReversal, d.PartialReversalID, d.PartiallyReversed, d.LockboxRecordID, d.QUAVENOLockboxType,
+         pc.PostingCode::varchar, COALESCE(pc.Type, 0), COALESCE(a.DateCreated, d.PostingDate),
+         i.InvoiceNumber::varchar, COALESCE(i.DateCreated, i.InvoiceDate), COALESCE(i.Refund, false), COALESCE(i.Voided, false), COALESCE(i.PaymentTypeID, 0),
+         p.PaymentID, p.CheckNumber::varchar, COALESCE(p.Voided, false)
+  FROM LoadUnitTransactionAccountDetails(-p_ClientID, p_TAcctID) d
+  JOIN ARTransactions a ON a.ARTransactionID = d.ARTransactionID
+  LEFT JOIN PostingCodes pc ON pc.PostingCodeID = d.PostingCodeID
+  LEFT JOIN Invoices i ON i.InvoiceID = d.RefundInvoiceID AND d.RefundInvoiceID > 0
+  LEFT JOIN LATERAL (SELECT y.* FROM LinkInvoiceToPayment lp JOIN Payments y ON y.PaymentID = lp.PaymentID
+                     WHERE lp.InvoiceID = i.InvoiceID AND NOT COALESCE(lp.IsDeleted, false) ORDER BY y.PaymentID DESC LIMIT 1) p ON true
+  ORDER BY d.PostingDate, d.ARTransactionID;
+$$;
+
+-- ReportDataGen.GetDelinquencyCounts: per client, its current owner accounts and how many of them are in an open delinquency.
+CREATE OR REPLACE FUNCTION MCB_RPT_GetDelinquencyCounts()
+RETURNS TABLE (ClientID integer, ClientName varchar, CurrentOwnerCount integer, CurrentOwnersInDelinquencyCount integer)
+LANGUAGE sql AS $$
+  SELECT c.ClientID, c.ClientName::varchar,
+         count(ua.UnitAccountID)::integer,
+         count(ua.UnitAccountID) FILTER (WHERE EXISTS (SELECT 1 FROM Delinquencies d WHERE d.UnitAccountID = ua.UnitAccountID
+                                                       AND COALESCE(d.Closed, 0) = 0 AND NOT COALESCE(d.IsDeleted, false)))::integer
+  FROM Clients c LEFT JOIN UnitAccounts ua ON ua.ClientID = c.ClientID AND COALESCE(ua.IsCurrent, true) AND NOT COALESCE(ua.IsDeleted, false)
+  WHERE NOT COALESCE(c.IsDeleted, false)
+  GROUP BY c.ClientID, c.ClientName ORDER BY c.ClientName;
+$$;
+
+-- ReportDataGen.GetVendorCounts: per client, the pass-through (vendor) fees billed to it (invoice lines of billing runs under
+-- billing records of a pass-through billing type, 1) on invoices dated in the range.
+CREATE OR REPLACE FUNCTION MCB_RPT_LoadVendorFeeData(p_StartDate timestamp, p_EndDate timestamp)
+RETURNS TABLE (ClientID integer, ClientName varchar, AmountCharged numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT c.ClientID, c.ClientName::varchar, sum(li.Amount)::numeric(19,4)
+  FROM MCBARTLineItemLinks l
+  JOIN InvoiceLineItems li ON li.LineItemID = l.LineItemID
+  JOIN Invoices i ON i.InvoiceID = l.InvoiceID AND NOT COALESCE(i.IsDeleted, false) AND NOT COALESCE(i.Voided, false)
+  JOIN Clients c ON c.ClientID = i.ClientID
+  JOIN MCBBillingRecords r ON r.BillingRecordID = l.BillingRecordID
+  JOIN MCBBillingTypes t ON t.BillingTypeID = r.BillingTypeID AND t.BillingTypeType = 1
+  WHERE NOT l.IsDeleted AND i.InvoiceDate >= date_trunc('day', p_StartDate) AND i.InvoiceDate < date_trunc('day', p_EndDate) + interval '1 day'
+  GROUP BY c.ClientID, c.ClientName ORDER BY c.ClientName;
+$$;
