@@ -1543,8 +1543,8 @@ $$;
 
 -- DelinquencyProcessing: every client's overrides of delinquency processes (excluded, balances, days).
 CREATE OR REPLACE FUNCTION LoadClientProcessOverrides()
-RETURNS SETOF DelinquencyOverrides LANGUAGE sql AS $$
-  SELECT * FROM DelinquencyOverrides WHERE StageID IS NULL AND NOT COALESCE(IsDeleted, false) ORDER BY ClientID, ProcessID;
+RETURNS SETOF DelinquencyProcessOverrides LANGUAGE sql AS $$
+  SELECT * FROM DelinquencyProcessOverrides WHERE NOT IsDeleted ORDER BY ClientID, DelinquencyProcessID, ID;
 $$;
 
 -- ===================================================================== bank integration (lockbox files, bank batches, reports)
@@ -2096,4 +2096,130 @@ LANGUAGE sql AS $$
   FROM CFTypes t JOIN CFLinks l ON l.CFTypeID = t.ID AND NOT COALESCE(l.IsDeleted, false)
   WHERE NOT COALESCE(t.IsDeleted, false) AND (l.RefID = p_clientid OR (COALESCE(p_groupid, 0) <> 0 AND l.RefID = p_groupid))
   ORDER BY t.CFDisplayName;
+$$;
+
+-- ===================================================================== lockbox files, reports, delinquency loads (round 6)
+
+-- 070 AutomatedBankingIntegration (Union Bank lockbox file): the bank's lockbox import definitions
+-- (ImportLinkToBank) of an import type.
+CREATE OR REPLACE FUNCTION LoadLockboxImports(p_importtypeenum integer)
+RETURNS TABLE (ImportDefinitionID integer, DefinitionName varchar, ImportTypeEnum integer, LockboxTAccountID integer, LockboxPostingCodeID integer, BankID integer)
+LANGUAGE sql AS $$
+  SELECT d.ImportDefinitionID, d.DefinitionName, d.ImportTypeEnum, d.LockboxTAccountID, d.LockboxPostingCodeID, l.BankID
+  FROM ImportDefinitions d JOIN ImportLinkToBank l ON l.ImportDefID = d.ImportDefinitionID
+  WHERE d.ImportTypeEnum = p_importtypeenum AND NOT d.IsDeleted ORDER BY l.BankID, l.LinkID;
+$$;
+
+-- 070: a lockbox file already imported (by its name): its LockboxFiles ID, else 0.
+CREATE OR REPLACE FUNCTION CheckForUsedLockboxFile(p_filename varchar)
+RETURNS TABLE (LBFileID integer) LANGUAGE sql AS $$
+  SELECT COALESCE((SELECT f.ID FROM LockboxFiles f WHERE f.FileName = p_filename AND NOT f.IsDeleted ORDER BY f.ID LIMIT 1), 0);
+$$;
+
+-- 070: a lockbox file (or a bank's run, 'DataVault', 'ConnectLive!') written as used; its new ID.
+CREATE OR REPLACE FUNCTION WriteUsedLockboxFile(p_filename varchar, p_userid integer)
+RETURNS TABLE (LBFileID integer) LANGUAGE sql AS $$
+  INSERT INTO LockboxFiles (FileName, CreatedBy) VALUES (p_filename, p_userid) RETURNING ID;
+$$;
+
+-- 070 SaveReport: the lockbox report of a run (its PDF is uploaded to DocBLOB after); @NewID out.
+CREATE OR REPLACE FUNCTION SaveLockboxReport(p_postingdate timestamp, p_bankid integer, p_transcount integer, p_lockboxfileid integer, p_userid integer, OUT NewID integer)
+LANGUAGE sql AS $$
+  INSERT INTO LockboxReports (PostingDate, BankID, TransCount, LockboxFileID, CreatedBy) VALUES (p_postingdate, p_bankid, p_transcount, p_lockboxfileid, p_userid)
+  RETURNING ReportID;
+$$;
+
+-- 070: after posting, each lockbox record points at the AR transaction that names it (LockboxRecordID).
+CREATE OR REPLACE FUNCTION FixLockboxRecordARTransactionMismatches()
+RETURNS void LANGUAGE sql AS $$
+  UPDATE LockboxRecords r SET ARTransactionID = t.ARTransactionID
+  FROM ARTransactions t
+  WHERE t.LockboxRecordID = r.RecordID AND NOT COALESCE(t.IsDeleted, false) AND r.ARTransactionID IS DISTINCT FROM t.ARTransactionID;
+$$;
+
+-- 070 (DataVault / QUAVENO records): whether a bank's document (its type, parent id and bank
+-- account number) was already posted.
+CREATE OR REPLACE FUNCTION AUTO_LockboxAlreadyPosted(p_doctype integer, p_parentid bigint, p_bankaccountnumber text)
+RETURNS TABLE (AlreadyPosted boolean) LANGUAGE sql AS $$
+  SELECT EXISTS (SELECT 1 FROM LockboxRecords r WHERE r.BankDataType = p_doctype AND r.ParentID = p_parentid
+                 AND r.BankAccountNumber::text = p_bankaccountnumber AND COALESCE(r.Posted, false) AND NOT r.IsDeleted);
+$$;
+CREATE OR REPLACE FUNCTION AUTO_LockboxAlreadyPosted(p_doctype integer, p_parentid bigint, p_bankaccountnumber numeric)
+RETURNS TABLE (AlreadyPosted boolean) LANGUAGE sql AS $$
+  SELECT x.AlreadyPosted FROM AUTO_LockboxAlreadyPosted(p_doctype, p_parentid, trunc(p_bankaccountnumber)::text) x;
+$$;
+
+-- 070 (QUAVENO, ELMENIA): where a payment of an account number under a lockbox (association) code
+-- posts; the prior-numbers flag comes as 1 or 0.
+CREATE OR REPLACE FUNCTION GetLockboxExtraData(p_accountnumber varchar, p_useprior integer, p_lockboxcode varchar)
+RETURNS TABLE (UnitAccountID integer, Description varchar, PostingCodeID integer, GroupID integer, ClientID integer, ClientName varchar, TAcctID integer, DisplayName varchar)
+LANGUAGE sql AS $$
+  SELECT * FROM LoadPostingInfoByAcctNumAndLockboxCode(p_accountnumber, p_lockboxcode, COALESCE(p_useprior, 0) <> 0);
+$$;
+
+-- 070 OutputQueuedCoupons: the clients that output coupons, with their coupon settings and
+-- statement late-fee settings.
+CREATE OR REPLACE FUNCTION GetCouponEligibleClients(p_userid integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, ClientCouponTypeID integer, ClientCouponCode varchar, ClientVendorCode varchar, ClientCouponMailCode integer,
+               BACClientCode varchar, BACClientSuffix varchar, BACIncludeTransAccount boolean, Message1 varchar, Message2 varchar, StatementDay integer,
+               StatementLateDays integer, StatementLateFee numeric(19,4), StatementLateFeeType integer, StatementLateFeePercentage numeric(19,4))
+LANGUAGE sql AS $$
+  SELECT c.ClientID, c.ClientName, s.ClientCouponTypeID, s.ClientCouponCode, s.ClientVendorCode, s.ClientCouponMailCode, s.BACClientCode, s.BACClientSuffix,
+         COALESCE(s.BACIncludeTransAccount, false), s.Message1, s.Message2, c.StatementDay, c.StatementLateDays, c.StatementLateFee, c.StatementLateFeeType,
+         c.StatementLateFeePercentage
+  FROM Clients c JOIN ClientCouponSettings s ON s.ClientID = c.ClientID AND NOT COALESCE(s.IsDeleted, false)
+  WHERE NOT c.IsDeleted AND COALESCE(s.ClientCouponTypeID, 0) <> 0 ORDER BY c.ClientName;
+$$;
+
+-- frmDelinquencyViewer / frmTransactionAccount: a client's posting codes linked to delinquency
+-- processes (first result set) and to fee types (second).
+CREATE OR REPLACE FUNCTION LoadClientDelinquencySettingsByClient(p_clientid integer)
+RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+BEGIN
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadclientdelinquencysettingsbyclient_dp') THEN EXECUTE 'CLOSE loadclientdelinquencysettingsbyclient_dp'; END IF;
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadclientdelinquencysettingsbyclient_dft') THEN EXECUTE 'CLOSE loadclientdelinquencysettingsbyclient_dft'; END IF;
+  EXECUTE format('DECLARE loadclientdelinquencysettingsbyclient_dp CURSOR WITH HOLD FOR
+    SELECT l.DelinquencyProcessID, l.ClientID, l.PostingCodeID FROM LinkClientPCtoDelinquencyProcess l WHERE l.ClientID = %s ORDER BY l.DelinquencyProcessID', COALESCE(p_clientid, 0));
+  EXECUTE format('DECLARE loadclientdelinquencysettingsbyclient_dft CURSOR WITH HOLD FOR
+    SELECT l.FeeTypeID, l.ClientID, l.PostingCodeID FROM LinkClientPCtoDelinquencyFeeType l WHERE l.ClientID = %s ORDER BY l.FeeTypeID', COALESCE(p_clientid, 0));
+  RETURN NEXT 'loadclientdelinquencysettingsbyclient_dp';
+  RETURN NEXT 'loadclientdelinquencysettingsbyclient_dft';
+END $$;
+
+-- frmConfigDelinquency / the delinquency forms: a client's own settings of a process (days to
+-- start, balances, the fees' cost center), as ClientDelinquencyProcessOverride reads them.
+CREATE OR REPLACE FUNCTION LoadClientProcessOverride(p_clientid integer, p_processid integer)
+RETURNS SETOF DelinquencyProcessOverrides LANGUAGE sql AS $$
+  SELECT * FROM DelinquencyProcessOverrides WHERE ClientID = p_clientid AND DelinquencyProcessID = p_processid AND NOT IsDeleted ORDER BY ID;
+$$;
+
+-- frmConfigDelinquency / frmDelinquencyViewer: a client's stage overrides.
+CREATE OR REPLACE FUNCTION LoadClientDelinquencyOverrides(p_clientid integer)
+RETURNS SETOF DelinquencyOverrides LANGUAGE sql AS $$
+  SELECT * FROM DelinquencyOverrides WHERE ClientID = p_clientid AND NOT COALESCE(IsDeleted, false) ORDER BY ProcessID, StageID, OverrideID;
+$$;
+
+-- frmDelinquencyViewer / frmTransactionAccount: a client's stage fee overrides.
+CREATE OR REPLACE FUNCTION LoadAllClientDelinquencyStageFeeOverrides(p_clientid integer)
+RETURNS TABLE (OverrideID integer, ClientID integer, FeeID integer, FeeTypeID integer, FeeTypeName varchar, ProcessID integer, StageID integer, Description varchar,
+               Amount numeric(19,4), OriginalAmount numeric(19,4), Percentage numeric(19,4), PercentageAmount numeric(19,4), Included boolean)
+LANGUAGE sql AS $$
+  SELECT * FROM LoadAllDelinquencyStageFeeOverrides() o WHERE o.ClientID = p_clientid;
+$$;
+
+-- frmConfigDelinquencyStageOrder / frmSelSuperAdvanceStages: every stage of every process in the
+-- order UpdateStageDisplayOrder saved.
+CREATE OR REPLACE FUNCTION LoadDelinquencyStagesForProcessOrder()
+RETURNS TABLE (StageID integer, ProcessID integer, ProcessName varchar, StageName varchar, StageCode varchar, DisplayOrder integer)
+LANGUAGE sql AS $$
+  SELECT s.StageID, s.ProcessID, p.ProcessName, s.StageName, s.StageCode, s.DisplayOrder
+  FROM DelinquencyStages s JOIN DelinquencyProcesses p ON p.ProcessID = s.ProcessID AND NOT COALESCE(p.IsDeleted, false)
+  WHERE NOT COALESCE(s.IsDeleted, false) ORDER BY s.DisplayOrder, p.ProcessName, s.StageID;
+$$;
+
+-- frmConfigureRunInterestProcesses / frmConfigureInterestProcess / RunInterestProcess: the run processes.
+CREATE OR REPLACE FUNCTION LoadRunInterestProcesses()
+RETURNS TABLE (RunProcessID integer, ProcessName varchar, Description varchar, LastRun timestamp)
+LANGUAGE sql AS $$
+  SELECT r.RunProcessID, r.ProcessName, r.Description, r.LastRun FROM InterestRunProcesses r WHERE NOT r.IsDeleted ORDER BY r.ProcessName, r.RunProcessID;
 $$;
