@@ -1347,3 +1347,110 @@ LANGUAGE sql STABLE AS $$
          NOT EXISTS (SELECT 1 FROM NotificationProcesses np WHERE NOT np.IsDeleted AND NOT EXISTS (SELECT 1 FROM NotificationStages s WHERE s.ProcessID = np.ProcessID))
   FROM Clients c WHERE c.ClientID = $1
 $$;
+
+-- ===== Round 6: account numbers, contact groups, field codes, pictures, violations, logins =====
+
+-- frmChangeOwnerWizard / 019 Import: the account number a new owner account of a home gets, as
+-- "number|read-only". The association's setting (else the company's) decides: Manual (4) leaves
+-- it to the user (empty, editable); with suffixes an old number gets the next free "-n" (or "n");
+-- otherwise the client code (1, and Global), the group code (2) or nothing (3, 5) is followed by
+-- the next free number, padded to the minimum length.
+CREATE OR REPLACE FUNCTION GenerateNewAccountNumber(UnitID integer, OldAccountNumber varchar)
+RETURNS TABLE (AccountNumber text) LANGUAGE plpgsql AS $$
+DECLARE
+  c record; setting integer; delim text; prefix text; n integer; candidate text;
+BEGIN
+  SELECT cl.ClientID, cl.ClientCode, g.GroupCode, COALESCE(NULLIF(cl.AccountNumberSetting, 0), m.AccountNumberSetting, 0) AS Setting,
+         COALESCE(cl.AccountNumberUseDelimiter, m.AccountNumberUseDelimiter, false) AS UseDelimiter,
+         COALESCE(cl.AccountNumberUseSuffix, false) OR COALESCE(m.AccountNumberUseSuffix, false) AS UseSuffix,
+         GREATEST(COALESCE(NULLIF(cl.AccountNumberMinLength, 0), m.AccountNumberMinLength, 0), 1) AS MinLength
+  INTO c
+  FROM Units u JOIN Clients cl ON cl.ClientID = u.ClientID LEFT JOIN Groups g ON g.GroupID = u.GroupID
+  LEFT JOIN LATERAL (SELECT * FROM MgmtCoSettings ORDER BY MgmtCoID LIMIT 1) m ON true
+  WHERE u.UnitID = $1;
+  IF c IS NULL THEN RETURN QUERY SELECT '|0'::text; RETURN; END IF;
+  setting := c.Setting;
+  delim := CASE WHEN c.UseDelimiter THEN '-' ELSE '' END;
+  IF setting = 4 THEN RETURN QUERY SELECT '|0'::text; RETURN; END IF;
+  IF c.UseSuffix AND COALESCE($2, '') <> '' THEN
+    n := 1;
+    LOOP
+      candidate := $2 || delim || n;
+      EXIT WHEN NOT EXISTS (SELECT 1 FROM UnitAccounts ua WHERE ua.ClientID = c.ClientID AND ua.AccountNumber = candidate AND NOT ua.IsDeleted);
+      n := n + 1;
+    END LOOP;
+    RETURN QUERY SELECT candidate || '|1'; RETURN;
+  END IF;
+  prefix := CASE setting WHEN 2 THEN COALESCE(c.GroupCode, '') WHEN 3 THEN '' WHEN 5 THEN '' ELSE COALESCE(NULLIF(c.ClientCode, ''), c.ClientID::text) END;
+  prefix := CASE WHEN prefix = '' THEN '' ELSE prefix || delim END;
+  n := (SELECT count(*) FROM UnitAccounts ua WHERE ua.ClientID = c.ClientID) + 1;
+  LOOP
+    candidate := prefix || lpad(n::text, c.MinLength, '0');
+    EXIT WHEN NOT EXISTS (SELECT 1 FROM UnitAccounts ua WHERE ua.ClientID = c.ClientID AND ua.AccountNumber = candidate AND NOT ua.IsDeleted);
+    n := n + 1;
+  END LOOP;
+  RETURN QUERY SELECT candidate || '|1';
+END $$;
+
+-- frmManageClientContactGroup / frmDXClientContacts / frmDXClientContact: an association's
+-- contact groups (ContactGroup(row)); the division is sent too.
+CREATE OR REPLACE FUNCTION LoadClientContactGroups(ClientID integer, DivisionID integer)
+RETURNS TABLE (GroupID integer, ClientID integer, GroupName varchar, ArcCommittee boolean, IncludeInBeneficialOwnerFilings boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT g.GroupID, g.ClientID, g.GroupName, COALESCE(g.ArcCommittee, false), COALESCE(g.IncludeInBeneficialOwnerFilings, false)
+  FROM ContactGroups g WHERE g.ClientID = $1 AND NOT g.IsDeleted ORDER BY g.GroupName, g.GroupID
+$$;
+
+-- frmFieldCodeChooser / frmEditDemoData / frmTemplatesCE: the field codes of a use (-1 all,
+-- 0 violation, 1 work order, 2 delinquency, 3 miscellaneous, 4 architectural, 5 maintenance
+-- company, 6 escrow documents, 7 report cover sheet), FieldCode(row).
+CREATE OR REPLACE FUNCTION LoadFieldCodes(UseType integer)
+RETURNS TABLE (ID integer, Code varchar, Violation boolean, WorkOrder boolean, Statement boolean, Delinquency boolean, Miscellaneous boolean, Architectural boolean,
+               MaintenanceCompany boolean, EscrowDocs boolean, ReportCoverSheet boolean, Email boolean, Description text, IsImage boolean, DemoData text,
+               Source varchar, SourceCC varchar, SourceVendor varchar, ColumnName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT f.ID, f.Code, f.Violation, f.WorkOrder, f.Statement, f.Delinquency, f.Miscellaneous, f.Architectural, f.MaintenanceCompany, f.EscrowDocs,
+         f.ReportCoverSheet, f.Email, f.Description, f.IsImage, f.DemoData, f.Source, f.SourceCC, f.SourceVendor, f.ColumnName
+  FROM FieldCodes f
+  WHERE NOT f.IsDeleted AND CASE $1 WHEN -1 THEN true WHEN 0 THEN f.Violation WHEN 1 THEN f.WorkOrder WHEN 2 THEN f.Delinquency WHEN 3 THEN f.Miscellaneous
+                                   WHEN 4 THEN f.Architectural WHEN 5 THEN f.MaintenanceCompany WHEN 6 THEN f.EscrowDocs WHEN 7 THEN f.ReportCoverSheet ELSE false END
+  ORDER BY f.Code, f.ID
+$$;
+
+-- frmUnitDetailsNew (pictures) / Functions (a letter's pictures): the pictures or recordings
+-- (PicRecType) of a record (RefType, RefID), PicRec(row), in their order; a picture order other
+-- than 0 turns it round (the latest first).
+CREATE OR REPLACE FUNCTION LoadPicsAndRecs(PicRecType integer, RefType integer, RefID integer, PicOrder integer)
+RETURNS SETOF PicRecs LANGUAGE sql STABLE AS $$
+  SELECT p.* FROM PicRecs p
+  WHERE COALESCE(p.PicRecType, 0) = $1 AND p.RefType = $2 AND p.RefID = $3 AND NOT p.IsDeleted
+  ORDER BY CASE WHEN COALESCE($4, 0) = 0 THEN COALESCE(p.DisplayOrder, 0) ELSE -COALESCE(p.DisplayOrder, 0) END,
+           CASE WHEN COALESCE($4, 0) = 0 THEN p.PicRecID ELSE -p.PicRecID END
+$$;
+
+-- frmChangeOwnerWizard / frmUnitList / frmDXPlatMap: a violation (Violation(row)) with its
+-- inspector's and author's names.
+CREATE OR REPLACE FUNCTION LoadViolation(ViolationID integer)
+RETURNS TABLE (ViolationID integer, ViolationNumber varchar, ClientID integer, GroupID integer, UnitID integer, UnitAccountID integer, KBCatID integer, KBItemID integer,
+               InspectorID integer, Inspector varchar, ViolationDate timestamp, ClosedDate timestamp, Print boolean, LocX integer, LocY integer, Latitude varchar,
+               Longitude varchar, Description text, Source integer, Status integer, ViolationType integer, AppealDate timestamp, RequiredAction text,
+               AutoFines boolean, AutoFineStartDate timestamp, MonitoredReasonID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT v.ViolationID, v.ViolationNumber::varchar, v.ClientID, v.GroupID, v.UnitID, v.UnitAccountID, v.KBCatID, v.KBItemID, v.InspectorID,
+         NULLIF(trim(COALESCE(e.FirstName, '') || ' ' || COALESCE(e.LastName, '')), '')::varchar, v.ViolationDate, v.ClosedDate, v.Print, v.LocX, v.LocY,
+         v.Latitude::varchar, v.Longitude::varchar, v.Description::text, v.Source, v.Status, v.ViolationType, v.AppealDate, v.RequiredAction::text, v.AutoFines,
+         v.AutoFineStartDate, v.MonitoredReasonID
+  FROM Violations v LEFT JOIN Employees e ON e.EmployeeID = v.InspectorID
+  WHERE v.ViolationID = $1 AND NOT v.IsDeleted
+$$;
+
+-- ucDXContact / frmCaliberWebSettings / frmCaliberWebClient: a contact's first owner portal login
+-- (user type 24, the contact), whose ID comes back.
+CREATE OR REPLACE FUNCTION SetContactLogin(ContactID integer, Username varchar, Password varchar)
+RETURNS TABLE (LoginID integer) LANGUAGE plpgsql AS $$
+DECLARE id integer;
+BEGIN
+  INSERT INTO Logins (Username, Password, UserType, RefID) VALUES ($2, $3, 24, $1) RETURNING Logins.LoginID INTO id;
+  UPDATE Contacts SET LoginID1 = id, LastModified = LOCALTIMESTAMP WHERE Contacts.ContactID = $1;
+  RETURN QUERY SELECT id;
+END $$;
