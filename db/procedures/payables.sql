@@ -1720,3 +1720,43 @@ BEGIN
   UPDATE Accounts SET BankAccountRequestID = id_ WHERE Accounts.AccountID = $1;
   RETURN QUERY SELECT id_;
 END $$;
+
+-- ===== Round 6: vendor lists and contacts, AP payment applications =====
+
+-- frmVendors / frmVendorCredits: the vendors at a level (-1 all, 0 a division's associations,
+-- 1 an association), by what they are assigned to (VendorAssignments, RefType 1 an association).
+CREATE OR REPLACE FUNCTION LoadVendorsShort(DataItemType integer, ID integer) RETURNS SETOF Vendors
+LANGUAGE sql STABLE AS $$
+  SELECT v.* FROM Vendors v
+  WHERE NOT v.IsDeleted
+    AND (COALESCE($1, -1) NOT IN (0, 1)
+         OR EXISTS (SELECT 1 FROM VendorAssignments a LEFT JOIN Clients c ON c.ClientID = a.RefID
+                    WHERE a.VendorID = v.VendorID AND a.RefType = 1 AND NOT COALESCE(a.DoNotAllow, false)
+                      AND (($1 = 1 AND a.RefID = $2) OR ($1 = 0 AND c.DivisionID = $2))))
+  ORDER BY COALESCE(NULLIF(v.DBA, ''), v.CompanyName), v.VendorID
+$$;
+
+-- Vendor.LoadVendorContacts: a vendor's contacts (VendorContact(row)), the primary one first.
+CREATE OR REPLACE FUNCTION LoadVendorContacts(VendorID integer) RETURNS SETOF VendorContacts
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM VendorContacts c WHERE c.VendorID = $1 AND NOT COALESCE(c.IsDeleted, false) ORDER BY COALESCE(c.IsPrimary, false) DESC, c.VContactID
+$$;
+
+-- 060 SaveFunctionsData.SavePaymentApplication: what a payment pays of an invoice line (0 adds);
+-- the row's ID comes back as out_ID.
+CREATE OR REPLACE FUNCTION SavePaymentApplicationAP(in_AppliedPaymentID integer, in_PaymentID integer, in_InvoiceID integer, in_LineItemID integer,
+  in_PaymentAccountID integer, in_CostCenterID integer, in_Amount numeric, in_GLTransactionID integer, in_UserID integer, in_IsDeleted boolean)
+RETURNS TABLE (out_ID integer) LANGUAGE plpgsql AS $$
+DECLARE id_ integer := $1;
+BEGIN
+  IF COALESCE(id_, 0) <= 0 THEN
+    INSERT INTO AppliedPaymentsAP (PaymentID, InvoiceID, LineItemID, PaymentGLAccount, CostCenterID, Amount, GLTransactionID, CreatedBy, IsDeleted)
+    VALUES (COALESCE($2, 0), COALESCE($3, 0), COALESCE($4, 0), COALESCE($5, 0), COALESCE($6, 0), COALESCE($7, 0), COALESCE($8, 0), $9, COALESCE($10, false))
+    RETURNING AppliedPaymentsAP.ID INTO id_;
+  ELSE
+    UPDATE AppliedPaymentsAP a SET PaymentID = COALESCE($2, 0), InvoiceID = COALESCE($3, 0), LineItemID = COALESCE($4, 0), PaymentGLAccount = COALESCE($5, 0),
+           CostCenterID = COALESCE($6, 0), Amount = COALESCE($7, 0), GLTransactionID = COALESCE($8, 0), IsDeleted = COALESCE($10, false)
+    WHERE a.ID = id_;
+  END IF;
+  RETURN QUERY SELECT id_;
+END $$;
