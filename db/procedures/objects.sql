@@ -879,15 +879,15 @@ BEGIN
   END IF;
 END $$;
 
--- CustomFieldCode: "savecustomfieldcode" (@NewID out) adds or changes a row of FieldCodes.
+-- CustomFieldCode: "savecustomfieldcode" (@NewID out) adds or changes a row of CustomFieldCodes.
 CREATE OR REPLACE FUNCTION savecustomfieldcode(p_fieldcodeid integer, p_fieldcodetype integer, p_code varchar, p_label varchar, p_description text, p_defaultvalue text, p_linktype integer, p_linkid integer, p_editable boolean, p_userid integer, OUT NewID integer)
 LANGUAGE plpgsql AS $$
 BEGIN
   IF coalesce(p_fieldcodeid, 0) > 0 THEN
-    UPDATE FieldCodes SET FieldCodeType = p_fieldcodetype, Code = p_code, Label = p_label, Description = p_description, DefaultValue = p_defaultvalue, LinkType = p_linktype, LinkID = p_linkid, Editable = p_editable WHERE FieldCodeID = p_fieldcodeid;
+    UPDATE CustomFieldCodes SET FieldCodeType = p_fieldcodetype, Code = p_code, Label = p_label, Description = p_description, DefaultValue = p_defaultvalue, LinkType = p_linktype, LinkID = p_linkid, Editable = p_editable WHERE FieldCodeID = p_fieldcodeid;
     NewID := p_fieldcodeid;
   ELSE
-    INSERT INTO FieldCodes (FieldCodeType, Code, Label, Description, DefaultValue, LinkType, LinkID, Editable)
+    INSERT INTO CustomFieldCodes (FieldCodeType, Code, Label, Description, DefaultValue, LinkType, LinkID, Editable)
     VALUES (p_fieldcodetype, p_code, p_label, p_description, p_defaultvalue, p_linktype, p_linkid, p_editable) RETURNING FieldCodeID INTO NewID;
   END IF;
 END $$;
@@ -3442,4 +3442,14 @@ CREATE OR REPLACE FUNCTION LoadCurrentUnitAccount(UnitID integer) RETURNS SETOF 
 LANGUAGE sql STABLE AS $$
   SELECT * FROM UnitAccounts ua WHERE ua.UnitID = $1 AND ua.IsCurrent AND NOT ua.IsDeleted
   ORDER BY ua.StartDate DESC NULLS LAST, ua.UnitAccountID DESC
+$$;
+
+-- BillingRecord (a rental owner's fee code, CalcType -100 per fee type): the association's
+-- homes' management fees of a system fee type.
+CREATE OR REPLACE FUNCTION LoadRentalMgmtFeeTypesForBilling(p_ClientID integer, p_SystemRentalFeeTypeID integer)
+RETURNS TABLE (RentalFeeID integer, UnitID integer, FeeType integer, Amount numeric(19,4), MinimumAmount numeric(19,4), SystemRentalFeeTypeID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT f.RentalFeeID, f.UnitID, f.FeeType, f.Amount, f.MinimumAmount, f.SystemRentalFeeTypeID
+  FROM RentalMgmtFees f JOIN Units u ON u.UnitID = f.UnitID
+  WHERE u.ClientID = $1 AND f.SystemRentalFeeTypeID = $2 AND NOT f.IsDeleted AND NOT u.IsDeleted ORDER BY f.UnitID, f.RentalFeeID
 $$;
