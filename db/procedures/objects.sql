@@ -1491,7 +1491,7 @@ BEGIN
 END $$;
 
 -- Violation: "saveviolation" (@NewID out) adds or changes a row of Violations.
-CREATE OR REPLACE FUNCTION saveviolation(p_violationid integer, p_violationnumber varchar, p_clientid integer, p_groupid integer, p_unitid integer, p_unitaccountid integer, p_kbcatid integer, p_kbitemid integer, p_inspectorid integer, p_violationdate timestamp, p_closeddate timestamp, p_print boolean, p_locx integer, p_locy integer, p_latitude varchar, p_longitude varchar, p_description text, p_source integer, p_status integer, p_appealdate timestamp, p_requiredaction text, p_autofines boolean, p_autofinestartdate timestamp, p_userid integer, p_monitoredreasonid integer, OUT NewID integer)
+CREATE OR REPLACE FUNCTION saveviolation(p_violationid integer, p_violationnumber varchar, p_clientid integer, p_groupid integer, p_unitid integer, p_unitaccountid integer, p_kbcatid integer, p_kbitemid integer, p_inspectorid integer, p_violationdate timestamp, p_closeddate timestamp, p_print boolean, p_locx integer, p_locy integer, p_latitude varchar, p_longitude varchar, p_description text, p_source integer, p_status integer, p_appealdate timestamp, p_requiredaction text, p_autofines boolean, p_autofinestartdate timestamp, p_userid integer, p_monitoredreasonid integer DEFAULT NULL, OUT NewID integer)
 LANGUAGE plpgsql AS $$
 BEGIN
   IF coalesce(p_violationid, 0) > 0 THEN
