@@ -101,9 +101,14 @@ Public Class PaymentsJobTests
 
     ' Interest: an interest process saved by its class and loaded again is run over the client's
     ' assessments: 18% a year on each unpaid assessment from its date, and on an assessment paid in
-    ' part, on what stays owed after the payment's date.
+    ' part, on what stays owed after the payment's date. The client's transactions are first put
+    ' back to the sample book's (other classes add and replace some of them).
     <Fact>
     Public Sub InterestProcess_SavedAndLoaded_ChargesInterestOnTheOpenAssessments()
+        Exec("DELETE FROM ARTransactions WHERE ClientID = 1 AND ARTransactionID > 9; " &
+             "INSERT INTO ARTransactions (ARTransactionID, ClientID, UnitAccountID, TAcctID, PostingCodeID, PostingDate, Amount, Description) VALUES " &
+             "(1, 1, 1, 1, 1, '2026-01-01', 150, 'Quarterly Assessment'), (2, 1, 2, 1, 1, '2026-01-01', 150, 'Quarterly Assessment'), (3, 1, 3, 1, 1, '2026-01-01', 150, 'Quarterly Assessment') " &
+             "ON CONFLICT (ARTransactionID) DO UPDATE SET ClientID = 1, UnitAccountID = EXCLUDED.UnitAccountID, TAcctID = 1, PostingCodeID = 1, PostingDate = EXCLUDED.PostingDate, Amount = 150, Reversed = false, ReversalID = 0, IsDeleted = false")
         Exec("DELETE FROM AppliedPayments; DELETE FROM AppliedInterest; DELETE FROM LateFeeExceptions; DELETE FROM InterestProcess_PostingCodes; DELETE FROM InterestProcesses; " &
              "INSERT INTO AppliedPayments (ARTransChargeID, ARTransPaymentID, Amount, PostingDate, ApplicationType) VALUES (2, 5, 100, '2026-01-15', 0)")
         Dim ip As New Delinquency.InterestProcess() With {.ClientID = 1, .Name = "Past-due interest", .Percentage = 18D, .Interval = AlmeVo.Enums.InterestIntervals.Annually,
