@@ -8,7 +8,7 @@
 //   ISNULL(a, b) -> tsql_isnull(a, b) (db/schema.sql; COALESCE that also takes a bit and 1/0);
 //   LEN( -> length(; SET XACT_ABORT/NOCOUNT ON|OFF -> dropped; @@IDENTITY and SCOPE_IDENTITY() -> lastval(); CONVERT(type, x[, style]) ->
 //   CAST(x AS type) (a date style to text through to_char); SELECT [DISTINCT] TOP n ... -> SELECT ... LIMIT n;
-//   EXEC name a, @p = b -> SELECT * FROM name(a, p => b), also a text that starts with a bare
+//   EXEC name a, @p = b -> SELECT * FROM name(a, p => b), also a text that starts with a bare (or bracketed)
 //   procedure name. A procedure that the database does not hold fails the call as SQL Server does
 //   (OleDbException "Could not find stored procedure 'Name'.").
 using System;
@@ -313,7 +313,7 @@ namespace System.Data.OleDb
             {
                 var x = t[i];
                 if (x.Kind == K.Space) continue;
-                bool bare = statementStart && i == Next(t, 0) && x.Kind == K.Word && !StatementWords.Contains(x.Text);
+                bool bare = statementStart && i == Next(t, 0) && (x.Kind == K.QIdent || (x.Kind == K.Word && !StatementWords.Contains(x.Text)));
                 statementStart = false;
                 if (x.IsSym("(")) { depth++; continue; }
                 if (x.IsSym(")")) { depth--; continue; }
