@@ -506,10 +506,10 @@ BEGIN
   END IF;
 END $$;
 
--- AlertEngine: "EXEC [GetAlertIDByType] <event type>, <enabled>" -> the alert kind of the event (scalar; the first).
-CREATE OR REPLACE FUNCTION GetAlertIDByType(p_AlertTypeID integer, p_Enabled boolean) RETURNS TABLE (ID integer)
+-- AlertEngine: "EXEC [GetAlertIDByType] <event type>, <enabled: 1/0>" -> the alert kind of the event (scalar; the first).
+CREATE OR REPLACE FUNCTION GetAlertIDByType(p_AlertTypeID integer, p_Enabled integer) RETURNS TABLE (ID integer)
 LANGUAGE sql STABLE AS $$
-  SELECT t.ID FROM AlertTypes t WHERE t.AlertTypeID = $1 AND NOT t.IsDeleted AND (NOT $2 OR t.Enabled) ORDER BY t.IsStatic DESC, t.ID LIMIT 1
+  SELECT t.ID FROM AlertTypes t WHERE t.AlertTypeID = $1 AND NOT t.IsDeleted AND (coalesce($2, 0) = 0 OR t.Enabled) ORDER BY t.IsStatic DESC, t.ID LIMIT 1
 $$;
 
 -- AlertEngine: "[CreateSubscriptions] <AlertTypeID>, <AlertID>, <ClientID>, <DisplayOn or NULL>" hands the alert to every
@@ -1051,4 +1051,87 @@ CREATE OR REPLACE FUNCTION GetCountKBCategories(p_Filter varchar, p_KBCatType in
 LANGUAGE sql STABLE AS $$
   SELECT count(*)::integer FROM KBCategories c
   WHERE c.KBCatType = $2 AND NOT coalesce(c.IsDeleted, false) AND c.CategoryName ILIKE coalesce($1, '') || '%'
+$$;
+
+-- AlertEngine: "EXEC [GetAlertData] <event type>" -> the configured alert kinds of the event (ID, the kind's key).
+CREATE OR REPLACE FUNCTION GetAlertData(p_AlertEventType integer) RETURNS TABLE (ID integer, AlertTypeID integer, AlertTypeText text, DisplayName text, Enabled boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT t.ID, t.AlertTypeID, t.AlertTypeText, t.DisplayName, t.Enabled FROM AlertTypes t
+  WHERE t.AlertTypeID = $1 AND NOT t.IsStatic AND NOT t.IsDeleted AND t.Enabled ORDER BY t.ID
+$$;
+
+-- AlertEngine: "EXEC [GetParamData] <event type>" -> the settings (AlertTypeID, AlertParameterName, AlertParameterValue)
+-- of the event's alert kinds.
+CREATE OR REPLACE FUNCTION GetParamData(p_AlertEventType integer) RETURNS SETOF AlertParameters
+LANGUAGE sql STABLE AS $$
+  SELECT p.* FROM AlertParameters p JOIN AlertTypes t ON t.ID = p.AlertTypeID
+  WHERE t.AlertTypeID = $1 AND NOT t.IsStatic AND NOT t.IsDeleted AND t.Enabled ORDER BY p.AlertTypeID, p.AlertParameterID
+$$;
+
+-- AlertEngine (balance threshold): "EXEC GetAlertTextData <AccountID>" -> the GL account's association (clientname) and
+-- the account (number - name).
+CREATE OR REPLACE FUNCTION GetAlertTextData(p_AccountID integer) RETURNS TABLE (clientname varchar, account text)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientName::varchar, a.AccountNumber || ' - ' || a.AccountName FROM Accounts a LEFT JOIN Clients c ON c.ClientID = a.ClientID
+  WHERE a.AccountID = $1
+$$;
+
+-- AlertEngine.LoadGatewaySubs: "[GetAlertGatewaySubs] @RefType, @AlertTypeID" -> the deliveries of the event's alerts
+-- through the gateway (e-mail 1, phone 2; a subscription to both, 3, serves each).
+CREATE OR REPLACE FUNCTION GetAlertGatewaySubs(p_RefType integer, p_AlertTypeID integer)
+RETURNS TABLE (SubID integer, AlertTypeID integer, RefType integer, UserType integer, UserID integer, EmailAddress varchar, PhoneNumber varchar, IsDeleted boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT s.SubID, s.AlertTypeID, s.RefType, s.UserType, s.UserID, s.EmailAddress, s.PhoneNumber, s.IsDeleted FROM AlertGatewaySubs s
+  WHERE s.AlertTypeID = $2 AND (s.RefType = $1 OR s.RefType = 3) AND NOT s.IsDeleted ORDER BY s.SubID
+$$;
+
+-- GatewaySub.Save: "[SaveAlertGatewaySub]" (@NewID out) adds (SubID 0) or changes a delivery subscription; IsDeleted flags it.
+CREATE OR REPLACE FUNCTION SaveAlertGatewaySub(p_SubID integer, p_AlertTypeID integer, p_RefType integer, p_UserType integer, p_UserID integer,
+  p_EmailAddress varchar, p_PhoneNumber varchar, p_ActiveUserID integer, p_IsDeleted boolean, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_SubID, 0) > 0 THEN
+    UPDATE AlertGatewaySubs SET AlertTypeID = p_AlertTypeID, RefType = p_RefType, UserType = p_UserType, UserID = p_UserID,
+      EmailAddress = p_EmailAddress, PhoneNumber = p_PhoneNumber, ModifiedBy = p_ActiveUserID, IsDeleted = coalesce(p_IsDeleted, false)
+    WHERE SubID = p_SubID;
+    NewID := p_SubID;
+  ELSE
+    INSERT INTO AlertGatewaySubs (AlertTypeID, RefType, UserType, UserID, EmailAddress, PhoneNumber, ModifiedBy, IsDeleted)
+    VALUES (p_AlertTypeID, p_RefType, p_UserType, p_UserID, p_EmailAddress, p_PhoneNumber, p_ActiveUserID, coalesce(p_IsDeleted, false))
+    RETURNING SubID INTO NewID;
+  END IF;
+END $$;
+
+-- AlertMessage.Save: "[SaveAlertMessage]" (@NewID out) adds (MessageID 0) or changes an outgoing alert message.
+CREATE OR REPLACE FUNCTION SaveAlertMessage(p_MessageID integer, p_RefType integer, p_SendTo varchar, p_SendFrom varchar, p_Header varchar,
+  p_Body varchar, p_Successful boolean, p_UserID integer, p_IsDeleted boolean, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_MessageID, 0) > 0 THEN
+    UPDATE AlertMessages SET RefType = p_RefType, SendTo = p_SendTo, SendFrom = p_SendFrom, Header = p_Header, Body = p_Body,
+      Successful = coalesce(p_Successful, false), ModifiedBy = p_UserID, IsDeleted = coalesce(p_IsDeleted, false)
+    WHERE MessageID = p_MessageID;
+    NewID := p_MessageID;
+  ELSE
+    INSERT INTO AlertMessages (RefType, SendTo, SendFrom, Header, Body, Successful, ModifiedBy, IsDeleted)
+    VALUES (p_RefType, p_SendTo, p_SendFrom, p_Header, p_Body, coalesce(p_Successful, false), p_UserID, coalesce(p_IsDeleted, false))
+    RETURNING MessageID INTO NewID;
+  END IF;
+END $$;
+
+-- frmScheduleItems: "EXEC ResetTask <ItemID>" clears the task's last run, so the scheduler takes it at its next run.
+CREATE OR REPLACE FUNCTION ResetTask(p_ItemID integer) RETURNS void
+LANGUAGE sql AS $$ UPDATE ScheduleItems SET LastRun = NULL WHERE ItemID = $1 $$;
+
+-- AlertEngine: "[CheckForAlertOfTypeX] <AlertTypes.ID>" -> whether the configured alert kind is there and on (count, scalar).
+CREATE OR REPLACE FUNCTION CheckForAlertOfTypeX(p_ID integer) RETURNS TABLE (AlertCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT count(*)::integer FROM AlertTypes t WHERE t.ID = $1 AND t.Enabled AND NOT t.IsDeleted
+$$;
+
+-- AlertEngine.HandleStaticAlerts: "[CheckForStaticAlertOfTypeX] <event type>" -> how many static alert kinds of the event
+-- are on (0: the static step is skipped) (scalar).
+CREATE OR REPLACE FUNCTION CheckForStaticAlertOfTypeX(p_AlertEventType integer) RETURNS TABLE (AlertCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT count(*)::integer FROM AlertTypes t WHERE t.AlertTypeID = $1 AND t.IsStatic AND t.Enabled AND NOT t.IsDeleted
 $$;
