@@ -1135,3 +1135,222 @@ CREATE OR REPLACE FUNCTION CheckForStaticAlertOfTypeX(p_AlertEventType integer) 
 LANGUAGE sql STABLE AS $$
   SELECT count(*)::integer FROM AlertTypes t WHERE t.AlertTypeID = $1 AND t.IsStatic AND t.Enabled AND NOT t.IsDeleted
 $$;
+
+-- ===== Architectural processes, stages and steps (033_ArcClasses, fMasterArcProcess) =====
+
+-- ArchitecturalProcess.Save / Delete: "SaveArchitecturalProcess" (@NewID out) adds (ProcessID 0) or changes an
+-- architectural process (a notification process of the given type); IsDeleted flags it.
+CREATE OR REPLACE FUNCTION SaveArchitecturalProcess(p_ProcessID integer, p_ProcessName varchar, p_ProcessType integer, p_TAcctID integer,
+  p_IsDeleted boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_ProcessID, 0) > 0 THEN
+    UPDATE NotificationProcesses SET ProcessName = p_ProcessName, ProcessType = p_ProcessType, TAcctID = p_TAcctID,
+      IsDeleted = coalesce(p_IsDeleted, false) WHERE ProcessID = p_ProcessID;
+    NewID := p_ProcessID;
+  ELSE
+    INSERT INTO NotificationProcesses (ProcessName, ProcessType, TAcctID, IsDeleted)
+    VALUES (p_ProcessName, p_ProcessType, p_TAcctID, coalesce(p_IsDeleted, false)) RETURNING ProcessID INTO NewID;
+  END IF;
+END $$;
+
+-- ArchitecturalProcess.LoadAppliesToTypes: "EXEC [LoadArchitecturalAppliesToTypes] <ProcessID>" -> the request types (TypeID).
+CREATE OR REPLACE FUNCTION LoadArchitecturalAppliesToTypes(p_ProcessID integer) RETURNS TABLE (TypeID integer)
+LANGUAGE sql STABLE AS $$ SELECT l.TypeID FROM ArcProcessTypeLinks l WHERE l.ProcessID = $1 ORDER BY l.TypeID $$;
+
+-- fMasterArcProcess: "[SaveArchitecturalAppliedTypesLinks] @ProcessID, @AppliedTypes" sets the process's request types
+-- to the pipe-terminated list ("3|7|"; "" none).
+CREATE OR REPLACE FUNCTION SaveArchitecturalAppliedTypesLinks(p_ProcessID integer, p_AppliedTypes varchar) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM ArcProcessTypeLinks WHERE ProcessID = $1;
+  INSERT INTO ArcProcessTypeLinks (ProcessID, TypeID)
+  SELECT DISTINCT $1, t::integer FROM unnest(string_to_array(coalesce($2, ''), '|')) t WHERE trim(t) <> '';
+$$;
+
+-- ArchitecturalProcess.LoadStages: "EXEC LoadArchitecturalStages <ProcessID>" -> three tables, handed over as cursors:
+-- the process's stages in order; the request types each applies to (StageID, ClientID, ArcTypeID); the associations'
+-- own durations (ClientID, StageID, Duration).
+CREATE OR REPLACE FUNCTION LoadArchitecturalStages(p_ProcessID integer)
+RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+BEGIN
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadarchitecturalstages_stages') THEN EXECUTE 'CLOSE loadarchitecturalstages_stages'; END IF;
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadarchitecturalstages_types') THEN EXECUTE 'CLOSE loadarchitecturalstages_types'; END IF;
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadarchitecturalstages_ovr') THEN EXECUTE 'CLOSE loadarchitecturalstages_ovr'; END IF;
+  EXECUTE 'DECLARE loadarchitecturalstages_stages CURSOR WITH HOLD FOR
+    SELECT s.ID, s.ProcessID, s.StageName, s.StageCode, s.Duration, s.AutoAdvance, s.AutoApprove, s.AutoReject, s.DisplayOrder,
+      s.ApprovalStage, s.RejectionStage, s.StatusID, s.AppliesToAll
+    FROM ArchitecturalStages s WHERE s.ProcessID = $1 AND NOT s.IsDeleted ORDER BY s.DisplayOrder, s.ID' USING p_ProcessID;
+  EXECUTE 'DECLARE loadarchitecturalstages_types CURSOR WITH HOLD FOR
+    SELECT l.StageID, l.ClientID, l.ArcTypeID FROM ArcStageTypeLinks l JOIN ArchitecturalStages s ON s.ID = l.StageID
+    WHERE s.ProcessID = $1 ORDER BY l.StageID, l.ClientID, l.ArcTypeID' USING p_ProcessID;
+  EXECUTE 'DECLARE loadarchitecturalstages_ovr CURSOR WITH HOLD FOR
+    SELECT o.ClientID, o.StageID, o.Duration FROM ClientArcStageSettings o JOIN ArchitecturalStages s ON s.ID = o.StageID
+    WHERE s.ProcessID = $1 ORDER BY o.ClientID, o.StageID' USING p_ProcessID;
+  RETURN NEXT 'loadarchitecturalstages_stages';
+  RETURN NEXT 'loadarchitecturalstages_types';
+  RETURN NEXT 'loadarchitecturalstages_ovr';
+END $$;
+
+-- ArchitecturalStage.Save / Delete: "[SaveArchitecturalStage]" (@NewID out) adds (ID 0) or changes a stage; IsDeleted flags it.
+CREATE OR REPLACE FUNCTION SaveArchitecturalStage(p_ID integer, p_ProcessID integer, p_StageName varchar, p_StageCode varchar, p_Duration integer,
+  p_AutoAdvance boolean, p_AutoApprove boolean, p_AutoReject boolean, p_ApprovalStage boolean, p_RejectionStage boolean, p_StatusID integer,
+  p_DisplayOrder integer, p_AppliesToAll boolean, p_IsDeleted boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_ID, 0) > 0 THEN
+    UPDATE ArchitecturalStages SET ProcessID = p_ProcessID, StageName = p_StageName, StageCode = p_StageCode, Duration = p_Duration,
+      AutoAdvance = coalesce(p_AutoAdvance, false), AutoApprove = coalesce(p_AutoApprove, false), AutoReject = coalesce(p_AutoReject, false),
+      ApprovalStage = coalesce(p_ApprovalStage, false), RejectionStage = coalesce(p_RejectionStage, false), StatusID = p_StatusID,
+      DisplayOrder = p_DisplayOrder, AppliesToAll = coalesce(p_AppliesToAll, true), IsDeleted = coalesce(p_IsDeleted, false), ModifiedBy = p_UserID
+    WHERE ID = p_ID;
+    NewID := p_ID;
+  ELSE
+    INSERT INTO ArchitecturalStages (ProcessID, StageName, StageCode, Duration, AutoAdvance, AutoApprove, AutoReject, ApprovalStage,
+      RejectionStage, StatusID, DisplayOrder, AppliesToAll, IsDeleted, ModifiedBy)
+    VALUES (p_ProcessID, p_StageName, p_StageCode, p_Duration, coalesce(p_AutoAdvance, false), coalesce(p_AutoApprove, false),
+      coalesce(p_AutoReject, false), coalesce(p_ApprovalStage, false), coalesce(p_RejectionStage, false), p_StatusID, p_DisplayOrder,
+      coalesce(p_AppliesToAll, true), coalesce(p_IsDeleted, false), p_UserID) RETURNING ID INTO NewID;
+  END IF;
+END $$;
+
+-- ArchitecturalStage.Save: "EXEC [ClearArcStageAppliesToTypes] <StageID>,<ClientID>" / "EXEC [SaveArcStageAppliesToTypes]
+-- <StageID>,<ClientID>,<TypeID>" clear and add the request types the stage applies to for the association (0: all).
+CREATE OR REPLACE FUNCTION ClearArcStageAppliesToTypes(p_StageID integer, p_ClientID integer) RETURNS void
+LANGUAGE sql AS $$ DELETE FROM ArcStageTypeLinks WHERE StageID = $1 AND ClientID = coalesce($2, 0) $$;
+CREATE OR REPLACE FUNCTION SaveArcStageAppliesToTypes(p_StageID integer, p_ClientID integer, p_TypeID integer) RETURNS void
+LANGUAGE sql AS $$ INSERT INTO ArcStageTypeLinks (StageID, ClientID, ArcTypeID) VALUES ($1, coalesce($2, 0), $3) $$;
+
+-- ArchitecturalStage.SaveClientSettingsOverride: "[SaveClientArcSettingsOverride] @StageID, @ClientID, @NumberOfDays, @UserID"
+-- keeps the association's own duration of the stage.
+CREATE OR REPLACE FUNCTION SaveClientArcSettingsOverride(p_StageID integer, p_ClientID integer, p_NumberOfDays integer, p_UserID integer) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE ClientArcStageSettings SET Duration = p_NumberOfDays, ModifiedBy = p_UserID WHERE StageID = p_StageID AND ClientID = p_ClientID;
+  IF NOT FOUND THEN
+    INSERT INTO ClientArcStageSettings (StageID, ClientID, Duration, ModifiedBy) VALUES (p_StageID, p_ClientID, p_NumberOfDays, p_UserID);
+  END IF;
+END $$;
+
+-- ArchitecturalStage.LoadSteps: "[LoadArcSteps] @StageID, @ClientID, @ArcItemID" -> two tables, handed over as cursors: the
+-- stage's steps as the association (and request) sees them (the shared ones not left out for it, and its own copies),
+-- with the names of their fee type, template and document; and the request types each applies to (StepID, ClientID,
+-- ArcTypeID).
+CREATE OR REPLACE FUNCTION LoadArcSteps(p_StageID integer, p_ClientID integer, p_ArcItemID integer)
+RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+BEGIN
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadarcsteps_steps') THEN EXECUTE 'CLOSE loadarcsteps_steps'; END IF;
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadarcsteps_types') THEN EXECUTE 'CLOSE loadarcsteps_types'; END IF;
+  EXECUTE 'DECLARE loadarcsteps_steps CURSOR WITH HOLD FOR
+    SELECT s.StepID, s.StepType, s.StepText, s.StepLongText, s.NotifyMgmtCo, s.NotifyOwner, s.NotifyBoard, s.RequiresPrior, s.SendLetter,
+      s.TemplateID, s.SendDocument, s.DocumentID, s.ApprovalCount, s.BoardApprovalOption, s.RequiresVerification, s.IsDeleted, s.StageID,
+      s.DisplayOrder, s.FeeAmount, s.FeeType, s.ReqDesc, s.ReqLongDesc, f.FeeTypeName, t.Name AS TemplateName, d.Description AS DocumentName,
+      d.FileName AS DocumentFileName, s.ResponsibleParty, s.CustomStep, s.ArcItemID, s.ClientID, s.AppliesToAll, s.OwnerTemplate, s.BoardTemplate
+    FROM ArcSteps s LEFT JOIN ArchitecturalFeeTypes f ON f.FeeTypeID = s.FeeType LEFT JOIN Templates t ON t.TemplateID = s.TemplateID
+      LEFT JOIN ArchitecturalDocuments d ON d.ID = s.DocumentID
+    WHERE s.StageID = $1 AND NOT s.IsDeleted
+      AND (s.ClientID = 0 OR s.ClientID = $2) AND (s.ArcItemID = 0 OR s.ArcItemID = $3)
+      AND NOT EXISTS (SELECT 1 FROM ArcStepOverrides o WHERE o.StepID = s.StepID AND NOT o.IsDeleted AND o.ClientID = $2 AND $2 <> 0
+        AND (o.ArcItemID = 0 OR o.ArcItemID = $3))
+    ORDER BY s.DisplayOrder, s.StepID' USING p_StageID, coalesce(p_ClientID, 0), coalesce(p_ArcItemID, 0);
+  EXECUTE 'DECLARE loadarcsteps_types CURSOR WITH HOLD FOR
+    SELECT l.StepID, l.ClientID, l.ArcTypeID FROM ArcStepTypeLinks l JOIN ArcSteps s ON s.StepID = l.StepID
+    WHERE s.StageID = $1 ORDER BY l.StepID, l.ClientID, l.ArcTypeID' USING p_StageID;
+  RETURN NEXT 'loadarcsteps_steps';
+  RETURN NEXT 'loadarcsteps_types';
+END $$;
+
+-- ArcStep.Save: "[SaveArcStep]" (@NewID out) adds (StepID 0) or changes a step; IsDeleted flags it.
+CREATE OR REPLACE FUNCTION SaveArcStep(p_ClientID integer, p_StepID integer, p_StageID integer, p_StepType integer, p_StepText text,
+  p_StepLongText text, p_NotifyOwner boolean, p_NotifyBoard boolean, p_NotifyMgmtCo boolean, p_RequiresPrior boolean, p_SendLetter boolean,
+  p_TemplateID integer, p_SendDocument boolean, p_DocumentID integer, p_ApprovalCount integer, p_BoardApprovalOption integer,
+  p_RequiresVerification boolean, p_DisplayOrder numeric, p_AppliesToAll boolean, p_ResponsibleParty integer, p_FeeAmount numeric,
+  p_FeeType integer, p_ReqDesc text, p_ReqLongDesc text, p_CustomStep boolean, p_OverrideClientID integer, p_ArcItemID integer,
+  p_IsDeleted boolean, p_UserID integer, p_OwnerTemplate text, p_BoardTemplate text, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_StepID, 0) > 0 THEN
+    UPDATE ArcSteps SET ClientID = coalesce(p_ClientID, 0), StageID = p_StageID, StepType = p_StepType, StepText = p_StepText,
+      StepLongText = p_StepLongText, NotifyOwner = coalesce(p_NotifyOwner, false), NotifyBoard = coalesce(p_NotifyBoard, false),
+      NotifyMgmtCo = coalesce(p_NotifyMgmtCo, false), RequiresPrior = coalesce(p_RequiresPrior, false), SendLetter = coalesce(p_SendLetter, false),
+      TemplateID = p_TemplateID, SendDocument = coalesce(p_SendDocument, false), DocumentID = p_DocumentID, ApprovalCount = p_ApprovalCount,
+      BoardApprovalOption = p_BoardApprovalOption, RequiresVerification = coalesce(p_RequiresVerification, false), DisplayOrder = p_DisplayOrder,
+      AppliesToAll = coalesce(p_AppliesToAll, true), ResponsibleParty = p_ResponsibleParty, FeeAmount = p_FeeAmount, FeeType = p_FeeType,
+      ReqDesc = p_ReqDesc, ReqLongDesc = p_ReqLongDesc, CustomStep = coalesce(p_CustomStep, false), OverrideClientID = coalesce(p_OverrideClientID, 0),
+      ArcItemID = coalesce(p_ArcItemID, 0), IsDeleted = coalesce(p_IsDeleted, false), ModifiedBy = p_UserID, OwnerTemplate = p_OwnerTemplate,
+      BoardTemplate = p_BoardTemplate
+    WHERE StepID = p_StepID;
+    NewID := p_StepID;
+  ELSE
+    INSERT INTO ArcSteps (ClientID, StageID, StepType, StepText, StepLongText, NotifyOwner, NotifyBoard, NotifyMgmtCo, RequiresPrior, SendLetter,
+      TemplateID, SendDocument, DocumentID, ApprovalCount, BoardApprovalOption, RequiresVerification, DisplayOrder, AppliesToAll, ResponsibleParty,
+      FeeAmount, FeeType, ReqDesc, ReqLongDesc, CustomStep, OverrideClientID, ArcItemID, IsDeleted, ModifiedBy, OwnerTemplate, BoardTemplate)
+    VALUES (coalesce(p_ClientID, 0), p_StageID, p_StepType, p_StepText, p_StepLongText, coalesce(p_NotifyOwner, false), coalesce(p_NotifyBoard, false),
+      coalesce(p_NotifyMgmtCo, false), coalesce(p_RequiresPrior, false), coalesce(p_SendLetter, false), p_TemplateID, coalesce(p_SendDocument, false),
+      p_DocumentID, p_ApprovalCount, p_BoardApprovalOption, coalesce(p_RequiresVerification, false), p_DisplayOrder, coalesce(p_AppliesToAll, true),
+      p_ResponsibleParty, p_FeeAmount, p_FeeType, p_ReqDesc, p_ReqLongDesc, coalesce(p_CustomStep, false), coalesce(p_OverrideClientID, 0),
+      coalesce(p_ArcItemID, 0), coalesce(p_IsDeleted, false), p_UserID, p_OwnerTemplate, p_BoardTemplate) RETURNING StepID INTO NewID;
+  END IF;
+END $$;
+
+-- ArcStep.Save: "EXEC [ClearArcAppliesToTypes] <StepID>,<ClientID>" / "EXEC [SaveArcAppliesToTypes] <StepID>,<ClientID>,<TypeID>"
+-- clear and add the request types the step applies to for the association (0: all).
+CREATE OR REPLACE FUNCTION ClearArcAppliesToTypes(p_StepID integer, p_ClientID integer) RETURNS void
+LANGUAGE sql AS $$ DELETE FROM ArcStepTypeLinks WHERE StepID = $1 AND ClientID = coalesce($2, 0) $$;
+CREATE OR REPLACE FUNCTION SaveArcAppliesToTypes(p_StepID integer, p_ClientID integer, p_TypeID integer) RETURNS void
+LANGUAGE sql AS $$ INSERT INTO ArcStepTypeLinks (StepID, ClientID, ArcTypeID) VALUES ($1, coalesce($2, 0), $3) $$;
+
+-- ArcStep.SaveOverride: "[SaveArcStepOverride] @ID, @StepID, @ClientID, @ArcItemID, @IsDeleted, @UserID" leaves the shared
+-- step out for the association (and request: ArcItemID); IsDeleted drops that again.
+CREATE OR REPLACE FUNCTION SaveArcStepOverride(p_ID integer, p_StepID integer, p_ClientID integer, p_ArcItemID integer, p_IsDeleted boolean,
+  p_UserID integer) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE ArcStepOverrides SET IsDeleted = false, ModifiedBy = p_UserID
+  WHERE StepID = p_StepID AND ClientID = p_ClientID AND ArcItemID = coalesce(p_ArcItemID, 0);
+  IF NOT FOUND THEN
+    INSERT INTO ArcStepOverrides (StepID, ClientID, ArcItemID, ModifiedBy) VALUES (p_StepID, p_ClientID, coalesce(p_ArcItemID, 0), p_UserID);
+  END IF;
+END $$;
+
+-- ArcStatusType.Save: "[SaveArcStatusType]" (@NewID out) adds (StatusID 0) or changes a stage status; IsDeleted flags it.
+CREATE OR REPLACE FUNCTION SaveArcStatusType(p_StatusID integer, p_StatusType integer, p_StatusText text, p_IsDeleted boolean, p_UserID integer,
+  OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_StatusID, 0) > 0 THEN
+    UPDATE ArcStatusTypes SET StatusType = p_StatusType, StatusText = p_StatusText, IsDeleted = coalesce(p_IsDeleted, false), ModifiedBy = p_UserID
+    WHERE StatusID = p_StatusID;
+    NewID := p_StatusID;
+  ELSE
+    INSERT INTO ArcStatusTypes (StatusType, StatusText, IsDeleted, ModifiedBy) VALUES (p_StatusType, p_StatusText, coalesce(p_IsDeleted, false), p_UserID)
+    RETURNING StatusID INTO NewID;
+  END IF;
+END $$;
+
+-- frmArcTypes: "EXEC [LoadArchitecturalStatusTypes]" -> the stage statuses (StatusID, StatusType, StatusText).
+CREATE OR REPLACE FUNCTION LoadArchitecturalStatusTypes() RETURNS TABLE (StatusID integer, StatusType integer, StatusText text)
+LANGUAGE sql STABLE AS $$ SELECT s.StatusID, s.StatusType, s.StatusText FROM ArcStatusTypes s WHERE NOT s.IsDeleted ORDER BY s.StatusText $$;
+
+-- ArchitecturalType.Save: "[SaveArchitecturalType]" (@NewID out) adds (ID 0) or changes a request type; IsDeleted flags it.
+CREATE OR REPLACE FUNCTION SaveArchitecturalType(p_ID integer, p_ArchitecturalType varchar, p_IsDeleted boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_ID, 0) > 0 THEN
+    UPDATE ArchitecturalTypes SET ArchitecturalType = p_ArchitecturalType, IsDeleted = coalesce(p_IsDeleted, false) WHERE ID = p_ID;
+    NewID := p_ID;
+  ELSE
+    INSERT INTO ArchitecturalTypes (ArchitecturalType, IsDeleted) VALUES (p_ArchitecturalType, coalesce(p_IsDeleted, false)) RETURNING ID INTO NewID;
+  END IF;
+END $$;
+
+-- ArchitecturalFeeType.Save: "[SaveArchitecturalFeeType]" (@NewID out) adds (FeeTypeID 0) or changes a fee type; IsDeleted flags it.
+CREATE OR REPLACE FUNCTION SaveArchitecturalFeeType(p_FeeTypeID integer, p_FeeTypeName varchar, p_IsDeleted boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_FeeTypeID, 0) > 0 THEN
+    UPDATE ArchitecturalFeeTypes SET FeeTypeName = p_FeeTypeName, IsDeleted = coalesce(p_IsDeleted, false) WHERE FeeTypeID = p_FeeTypeID;
+    NewID := p_FeeTypeID;
+  ELSE
+    INSERT INTO ArchitecturalFeeTypes (FeeTypeName, IsDeleted) VALUES (p_FeeTypeName, coalesce(p_IsDeleted, false)) RETURNING FeeTypeID INTO NewID;
+  END IF;
+END $$;

@@ -25,3 +25,76 @@ ALTER TABLE AlertMessages ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DE
 
 -- The scheduler's last run of a task (ScheduleItem.LastRunDate reads LastRun; ResetTask clears it).
 ALTER TABLE ScheduleItems ADD COLUMN IF NOT EXISTS LastRun timestamp;
+
+-- Architectural processes are the notification processes of type 2 (LoadNotificationProcesses 2); ArchitecturalProcess
+-- saves its T-account and reads its association.
+ALTER TABLE NotificationProcesses ADD COLUMN IF NOT EXISTS TAcctID integer;
+ALTER TABLE NotificationProcesses ADD COLUMN IF NOT EXISTS ClientID integer;
+
+-- The request types an architectural process applies to (SaveArchitecturalAppliedTypesLinks).
+CREATE TABLE IF NOT EXISTS ArcProcessTypeLinks (ProcessID integer NOT NULL, TypeID integer NOT NULL);
+
+-- The stages of an architectural process (ArchitecturalStage), the request types a stage applies to (for all
+-- associations: ClientID 0, or one association), and an association's own duration of a stage.
+CREATE TABLE IF NOT EXISTS ArchitecturalStages (ID serial PRIMARY KEY);
+ALTER TABLE ArchitecturalStages ADD COLUMN IF NOT EXISTS ProcessID integer;
+ALTER TABLE ArchitecturalStages ADD COLUMN IF NOT EXISTS StageName varchar(255);
+ALTER TABLE ArchitecturalStages ADD COLUMN IF NOT EXISTS StageCode varchar(50);
+ALTER TABLE ArchitecturalStages ADD COLUMN IF NOT EXISTS Duration integer;
+ALTER TABLE ArchitecturalStages ADD COLUMN IF NOT EXISTS AutoAdvance boolean NOT NULL DEFAULT false;
+ALTER TABLE ArchitecturalStages ADD COLUMN IF NOT EXISTS AutoApprove boolean NOT NULL DEFAULT false;
+ALTER TABLE ArchitecturalStages ADD COLUMN IF NOT EXISTS AutoReject boolean NOT NULL DEFAULT false;
+ALTER TABLE ArchitecturalStages ADD COLUMN IF NOT EXISTS ApprovalStage boolean NOT NULL DEFAULT false;
+ALTER TABLE ArchitecturalStages ADD COLUMN IF NOT EXISTS RejectionStage boolean NOT NULL DEFAULT false;
+ALTER TABLE ArchitecturalStages ADD COLUMN IF NOT EXISTS StatusID integer;
+ALTER TABLE ArchitecturalStages ADD COLUMN IF NOT EXISTS DisplayOrder integer;
+ALTER TABLE ArchitecturalStages ADD COLUMN IF NOT EXISTS AppliesToAll boolean NOT NULL DEFAULT true;
+ALTER TABLE ArchitecturalStages ADD COLUMN IF NOT EXISTS ModifiedBy integer;
+ALTER TABLE ArchitecturalStages ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+CREATE TABLE IF NOT EXISTS ArcStageTypeLinks (StageID integer NOT NULL, ClientID integer NOT NULL DEFAULT 0, ArcTypeID integer NOT NULL);
+CREATE TABLE IF NOT EXISTS ClientArcStageSettings (StageID integer NOT NULL, ClientID integer NOT NULL, Duration integer, ModifiedBy integer);
+
+-- The steps of a stage (ArcStep): shared (ClientID 0) or an association's own copy (CustomStep, for one request
+-- when ArcItemID is set); the request types a step applies to; a shared step left out for an association or request.
+CREATE TABLE IF NOT EXISTS ArcSteps (StepID serial PRIMARY KEY);
+ALTER TABLE ArcSteps ADD COLUMN IF NOT EXISTS ClientID integer NOT NULL DEFAULT 0;
+ALTER TABLE ArcSteps ADD COLUMN IF NOT EXISTS StageID integer;
+ALTER TABLE ArcSteps ADD COLUMN IF NOT EXISTS StepType integer;
+ALTER TABLE ArcSteps ADD COLUMN IF NOT EXISTS StepText text;
+ALTER TABLE ArcSteps ADD COLUMN IF NOT EXISTS StepLongText text;
+ALTER TABLE ArcSteps ADD COLUMN IF NOT EXISTS NotifyOwner boolean NOT NULL DEFAULT false;
+ALTER TABLE ArcSteps ADD COLUMN IF NOT EXISTS NotifyBoard boolean NOT NULL DEFAULT false;
+ALTER TABLE ArcSteps ADD COLUMN IF NOT EXISTS NotifyMgmtCo boolean NOT NULL DEFAULT false;
+ALTER TABLE ArcSteps ADD COLUMN IF NOT EXISTS RequiresPrior boolean NOT NULL DEFAULT false;
+ALTER TABLE ArcSteps ADD COLUMN IF NOT EXISTS SendLetter boolean NOT NULL DEFAULT false;
+ALTER TABLE ArcSteps ADD COLUMN IF NOT EXISTS TemplateID integer;
+ALTER TABLE ArcSteps ADD COLUMN IF NOT EXISTS SendDocument boolean NOT NULL DEFAULT false;
+ALTER TABLE ArcSteps ADD COLUMN IF NOT EXISTS DocumentID integer;
+ALTER TABLE ArcSteps ADD COLUMN IF NOT EXISTS ApprovalCount integer;
+ALTER TABLE ArcSteps ADD COLUMN IF NOT EXISTS BoardApprovalOption integer;
+ALTER TABLE ArcSteps ADD COLUMN IF NOT EXISTS RequiresVerification boolean NOT NULL DEFAULT false;
+ALTER TABLE ArcSteps ADD COLUMN IF NOT EXISTS DisplayOrder numeric(19,4);
+ALTER TABLE ArcSteps ADD COLUMN IF NOT EXISTS AppliesToAll boolean NOT NULL DEFAULT true;
+ALTER TABLE ArcSteps ADD COLUMN IF NOT EXISTS ResponsibleParty integer;
+ALTER TABLE ArcSteps ADD COLUMN IF NOT EXISTS FeeAmount numeric(19,4);
+ALTER TABLE ArcSteps ADD COLUMN IF NOT EXISTS FeeType integer;
+ALTER TABLE ArcSteps ADD COLUMN IF NOT EXISTS ReqDesc text;
+ALTER TABLE ArcSteps ADD COLUMN IF NOT EXISTS ReqLongDesc text;
+ALTER TABLE ArcSteps ADD COLUMN IF NOT EXISTS CustomStep boolean NOT NULL DEFAULT false;
+ALTER TABLE ArcSteps ADD COLUMN IF NOT EXISTS OverrideClientID integer NOT NULL DEFAULT 0;
+ALTER TABLE ArcSteps ADD COLUMN IF NOT EXISTS ArcItemID integer NOT NULL DEFAULT 0;
+ALTER TABLE ArcSteps ADD COLUMN IF NOT EXISTS OwnerTemplate text;
+ALTER TABLE ArcSteps ADD COLUMN IF NOT EXISTS BoardTemplate text;
+ALTER TABLE ArcSteps ADD COLUMN IF NOT EXISTS ModifiedBy integer;
+ALTER TABLE ArcSteps ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+CREATE TABLE IF NOT EXISTS ArcStepTypeLinks (StepID integer NOT NULL, ClientID integer NOT NULL DEFAULT 0, ArcTypeID integer NOT NULL);
+CREATE TABLE IF NOT EXISTS ArcStepOverrides (ID serial PRIMARY KEY, StepID integer, ClientID integer, ArcItemID integer NOT NULL DEFAULT 0,
+  IsDeleted boolean NOT NULL DEFAULT false, ModifiedBy integer);
+
+-- The statuses an architectural stage shows (ArcStatusType; StatusType 0 standard, 1 approved, 2 rejected).
+CREATE TABLE IF NOT EXISTS ArcStatusTypes (StatusID serial PRIMARY KEY, StatusType integer, StatusText text, ModifiedBy integer,
+  IsDeleted boolean NOT NULL DEFAULT false);
+
+-- The documents of an architectural stage (ArchitecturalDocument; a step may send one).
+CREATE TABLE IF NOT EXISTS ArchitecturalDocuments (ID serial PRIMARY KEY, ProcessID integer, StageID integer, Description varchar(255),
+  DocumentType varchar(255), FileName varchar(255), UniqueFileName varchar(255), ModifiedBy integer, IsDeleted boolean NOT NULL DEFAULT false);

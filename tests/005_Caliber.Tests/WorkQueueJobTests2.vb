@@ -46,4 +46,36 @@ Public Class WorkQueueJobTests2
         Assert.Contains(sent(0), ids)
         Assert.DoesNotContain(sent(1), ids)
     End Sub
+
+    Private Function LoadArcProcess(name As String, clientID As Integer, typeID As Integer) As ArcClasses.ArchitecturalProcess
+        Dim er As String = "", ds As New DataSet
+        Assert.True(mDB.Data.SelectFill("EXEC LoadNotificationProcesses 2", "NP", ds, er), er)
+        Dim p As New ArcClasses.ArchitecturalProcess(ds.Tables("NP").Select("ProcessName = '" & name & "'").Single(), 0, clientID)
+        Assert.True(p.LoadStages(clientID, typeID, er), er)
+        Return p
+    End Function
+
+    ' Architectural processes (fMasterArcProcess): a process saved with a stage for one request
+    ' type and a step is read back in the process tree's load, and the stage is left out for
+    ' requests of another type.
+    <Fact>
+    Public Sub ASavedArchitecturalProcess_IsLoadedWithItsStageAndStep()
+        Dim er As String = ""
+        Dim p As New ArcClasses.ArchitecturalProcess(0, 0) With {.ProcessName = "Fence requests", .ProcessType = Common_Objects.NotificationProcess.NotificationProcessTypes.Architectural}
+        Assert.True(p.Save(er), er)
+        Dim st As New ArcClasses.ArchitecturalStage(0, 0, 0) With {.ProcessID = p.ProcessID, .StageName = "Review", .NumberOfDays = 14, .AppliesToAll = False,
+            .AppliesToTypes = New List(Of Integer) From {3}}
+        Assert.True(st.Save(er), er)
+        Dim stp As New ArcClasses.ArcStep(st.StageID, 0) With {.StepText = "Send to the committee", .NotifyBoard = True}
+        Assert.True(stp.Save(0, er), er)
+
+        Dim loaded = CType(LoadArcProcess("Fence requests", 0, 0).Stages.Cast(Of ArcClasses.ArchitecturalStage).Single(), ArcClasses.ArchitecturalStage)
+        Assert.Equal({"Review", "14"}, {loaded.StageName, CStr(loaded.NumberOfDays)})
+        Assert.Equal({3}, loaded.AppliesToTypes)
+        Dim steps = loaded.Steps
+        Assert.Equal("Send to the committee", steps.Single().StepText)
+        Assert.True(steps.Single().NotifyBoard)
+        Assert.Single(LoadArcProcess("Fence requests", 1, 3).Stages)
+        Assert.Empty(LoadArcProcess("Fence requests", 1, 4).Stages)
+    End Sub
 End Class
