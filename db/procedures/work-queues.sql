@@ -1354,3 +1354,177 @@ BEGIN
     INSERT INTO ArchitecturalFeeTypes (FeeTypeName, IsDeleted) VALUES (p_FeeTypeName, coalesce(p_IsDeleted, false)) RETURNING FeeTypeID INTO NewID;
   END IF;
 END $$;
+
+-- ===== Architectural requests (ArchitecturalItem, frmArchitectural, frmDXArchitecturalViewer) =====
+
+-- ArchitecturalItem.Save: "[SaveUnitArchitectural]" (@NewID out) adds (ArchitecturalID 0) or changes a request; IsDeleted
+-- (1/0) flags it.
+CREATE OR REPLACE FUNCTION SaveUnitArchitectural(p_ArchitecturalID integer, p_ProcessID integer, p_ClientID integer, p_GroupID integer,
+  p_UnitID integer, p_TAcctID integer, p_ProcessStartDate timestamp, p_Status integer, p_RequestTypeID integer, p_PrimaryStatus integer,
+  p_VendorID integer, p_IsDeleted integer, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_ArchitecturalID, 0) > 0 THEN
+    UPDATE ArchitecturalItems SET ProcessID = p_ProcessID, ClientID = p_ClientID, GroupID = p_GroupID, UnitID = p_UnitID, TAcctID = p_TAcctID,
+      ProcessStartDate = p_ProcessStartDate, Status = p_Status, RequestTypeID = p_RequestTypeID, PrimaryStatus = coalesce(p_PrimaryStatus, -1),
+      VendorID = p_VendorID, IsDeleted = coalesce(p_IsDeleted, 0) <> 0, ModifiedBy = p_UserID
+    WHERE ArchitecturalID = p_ArchitecturalID;
+    NewID := p_ArchitecturalID;
+  ELSE
+    INSERT INTO ArchitecturalItems (ProcessID, ClientID, GroupID, UnitID, TAcctID, ProcessStartDate, Status, RequestTypeID, PrimaryStatus,
+      VendorID, IsDeleted, CreatedByType, CreatedBy, ModifiedBy)
+    VALUES (p_ProcessID, p_ClientID, p_GroupID, p_UnitID, p_TAcctID, coalesce(p_ProcessStartDate, now()::timestamp), p_Status, p_RequestTypeID,
+      coalesce(p_PrimaryStatus, -1), p_VendorID, coalesce(p_IsDeleted, 0) <> 0, 1, p_UserID, p_UserID) RETURNING ArchitecturalID INTO NewID;
+  END IF;
+END $$;
+
+-- The requests with what the viewer and the request form read: the process, request type, home, current account,
+-- current stage (that of the latest step taken, else the process's first), its status and the date of the next action
+-- (the latest step's date, else the start, plus the stage's duration).
+DROP VIEW IF EXISTS ArchitecturalItemDetail CASCADE;
+CREATE VIEW ArchitecturalItemDetail AS
+  SELECT x.*, st.StageName, st.StageCode, ss.StatusText AS CurrentStatus, ss.StatusText,
+    (coalesce(x.LastActionDate, x.ProcessStartDate) + make_interval(days => coalesce(st.Duration, 0)))::timestamp AS NextActionDate
+  FROM (
+    SELECT a.ArchitecturalID, a.ProcessID, p.ProcessName::varchar AS ProcessName, a.RequestTypeID, t.ArchitecturalType::varchar AS RequestType,
+      a.ClientID, c.ClientName::varchar AS ClientName, a.GroupID, g.GroupName::varchar AS GroupName, a.UnitID, ua.UnitAccountID,
+      ua.AccountNumber::varchar AS AccountNumber, a.TAcctID, a.ProcessStartDate, a.Status, a.PrimaryStatus, a.VendorID,
+      coalesce(v.CompanyName, v.VendorName)::varchar AS Vendor, u.LotNumber, u.UnitNumber::varchar AS UnitNumber, u.Address1::varchar AS Address,
+      lpad(a.ArchitecturalID::text, 6, '0') AS ApplicationNumber, a.CreatedByType, a.IsDeleted,
+      coalesce((SELECT sa.StageID FROM ArcStepActions sa WHERE sa.ArcItemID = a.ArchitecturalID AND NOT sa.IsDeleted AND coalesce(sa.StageID, 0) > 0
+                ORDER BY sa.ActionDate DESC, sa.ID DESC LIMIT 1),
+               (SELECT s.ID FROM ArchitecturalStages s WHERE s.ProcessID = a.ProcessID AND NOT s.IsDeleted ORDER BY s.DisplayOrder, s.ID LIMIT 1)) AS StageID,
+      (SELECT max(sa.ActionDate) FROM ArcStepActions sa WHERE sa.ArcItemID = a.ArchitecturalID AND NOT sa.IsDeleted) AS LastActionDate
+    FROM ArchitecturalItems a
+      LEFT JOIN NotificationProcesses p ON p.ProcessID = a.ProcessID LEFT JOIN ArchitecturalTypes t ON t.ID = a.RequestTypeID
+      LEFT JOIN Clients c ON c.ClientID = a.ClientID LEFT JOIN Groups g ON g.GroupID = a.GroupID LEFT JOIN Units u ON u.UnitID = a.UnitID
+      LEFT JOIN Vendors v ON v.VendorID = a.VendorID
+      LEFT JOIN LATERAL (SELECT x.UnitAccountID, x.AccountNumber FROM UnitAccounts x WHERE x.UnitID = a.UnitID AND NOT x.IsDeleted
+                         ORDER BY x.IsCurrent DESC, x.UnitAccountID DESC LIMIT 1) ua ON true
+  ) x LEFT JOIN ArchitecturalStages st ON st.ID = x.StageID LEFT JOIN ArcStatusTypes ss ON ss.StatusID = st.StatusID;
+
+-- frmArchitectural / ArchitecturalProcessing: "[LoadArchitecturalItem] @ArchitecturalID" -> the request.
+CREATE OR REPLACE FUNCTION LoadArchitecturalItem(p_ArchitecturalID integer) RETURNS SETOF ArchitecturalItemDetail
+LANGUAGE sql STABLE AS $$ SELECT * FROM ArchitecturalItemDetail d WHERE d.ArchitecturalID = $1 $$;
+
+-- frmDXArchitecturalViewer: "EXEC LoadArchitecturalItems <UnitID>, <UnitAccountID>, <GroupID>, <ClientID>, <DivisionID>, <UserID>
+-- [, <days>]" -> the requests of the home / account / group / association / division (0: any; the user's dashboard has
+-- chosen them, so UserID restricts nothing), started in
+-- the last <days> when given, with the home's owner, the latest note, whether a letter is ready (ReadyToPrint) and the
+-- attention flag (1 when the next action is due).
+CREATE OR REPLACE FUNCTION LoadArchitecturalItems(p_UnitID integer, p_UnitAccountID integer, p_GroupID integer, p_ClientID integer,
+  p_DivisionID integer, p_UserID integer, p_Days integer DEFAULT NULL)
+RETURNS TABLE (ReadyToPrint boolean, AttentionRequired integer, ArchitecturalID integer, ProcessID integer, ProcessName varchar, RequestTypeID integer,
+  RequestType varchar, StatusText text, ProcessStartDate timestamp, AccountNumber varchar, LotNumber integer, Homeowner text, StageID integer,
+  StageCode varchar, StageName varchar, Address varchar, GroupName varchar, ClientName varchar, NextActionDate timestamp, UnitNumber varchar,
+  ApplicationNumber text, MostRecentNote text, AllNotes text, CanPrint boolean, StepTemplateIDs text, Vendor varchar, PrimaryStatus integer,
+  CreatedByType integer, ClientID integer, GroupID integer, UnitID integer, UnitAccountID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT false, CASE WHEN d.PrimaryStatus = -1 AND d.NextActionDate <= now()::timestamp THEN 1 ELSE 0 END, d.ArchitecturalID, d.ProcessID,
+    d.ProcessName, d.RequestTypeID, d.RequestType, d.StatusText, d.ProcessStartDate, d.AccountNumber, d.LotNumber,
+    (SELECT ct.DisplayName::text FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID
+     WHERE l.UnitAccountID = d.UnitAccountID AND l.IsPrimary LIMIT 1),
+    d.StageID, d.StageCode, d.StageName, d.Address, d.GroupName, d.ClientName, d.NextActionDate, d.UnitNumber, d.ApplicationNumber,
+    (SELECT n.Note::text FROM Notes n WHERE n.RefType = 417 AND n.RefID = d.ArchitecturalID AND NOT n.IsDeleted ORDER BY n.NoteDate DESC, n.NoteID DESC LIMIT 1),
+    (SELECT string_agg(n.Note::text, E'\n' ORDER BY n.NoteDate, n.NoteID) FROM Notes n WHERE n.RefType = 417 AND n.RefID = d.ArchitecturalID AND NOT n.IsDeleted),
+    EXISTS (SELECT 1 FROM ArcSteps s WHERE s.StageID = d.StageID AND s.SendLetter AND NOT s.IsDeleted),
+    (SELECT string_agg(s.TemplateID::text, ',' ORDER BY s.DisplayOrder) FROM ArcSteps s WHERE s.StageID = d.StageID AND s.SendLetter AND NOT s.IsDeleted),
+    d.Vendor, d.PrimaryStatus, d.CreatedByType, d.ClientID, d.GroupID, d.UnitID, d.UnitAccountID
+  FROM ArchitecturalItemDetail d
+  WHERE NOT d.IsDeleted
+    AND (coalesce($1, 0) = 0 OR d.UnitID = $1) AND (coalesce($2, 0) = 0 OR d.UnitAccountID = $2)
+    AND (coalesce($3, 0) = 0 OR d.GroupID = $3) AND (coalesce($4, 0) = 0 OR d.ClientID = $4)
+    AND (coalesce($5, 0) = 0 OR d.ClientID IN (SELECT c.ClientID FROM Clients c WHERE c.DivisionID = $5))
+    AND ($7 IS NULL OR d.ProcessStartDate >= now()::timestamp - make_interval(days => $7))
+  ORDER BY d.ProcessStartDate DESC
+$$;
+
+-- ArcStepAction.Save: "[SaveArcStepAction]" adds (ID 0) or changes a step taken on a request; IsDeleted flags it.
+CREATE OR REPLACE FUNCTION SaveArcStepAction(p_ID integer, p_ArcItemID integer, p_StageID integer, p_StepID integer, p_StepType integer,
+  p_StepText text, p_TemplateID integer, p_RefID integer, p_ActionDate timestamp, p_BatchID integer, p_IsDeleted boolean, p_UserID integer) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_ID, 0) > 0 THEN
+    UPDATE ArcStepActions SET ArcItemID = p_ArcItemID, StageID = p_StageID, StepID = p_StepID, StepType = p_StepType, StepText = p_StepText,
+      TemplateID = p_TemplateID, RefID = p_RefID, ActionDate = p_ActionDate, BatchID = p_BatchID, IsDeleted = coalesce(p_IsDeleted, false),
+      ModifiedBy = p_UserID WHERE ID = p_ID;
+  ELSE
+    INSERT INTO ArcStepActions (ArcItemID, StageID, StepID, StepType, StepText, TemplateID, RefID, ActionDate, BatchID, IsDeleted, ModifiedBy)
+    VALUES (p_ArcItemID, p_StageID, p_StepID, p_StepType, p_StepText, p_TemplateID, p_RefID, p_ActionDate, p_BatchID, coalesce(p_IsDeleted, false), p_UserID);
+  END IF;
+END $$;
+
+-- ArchitecturalItem.LoadStepActions / the viewer's details: "[LoadArchitecturalStepActions] @ArchitecturalID" -> the steps
+-- taken on the request, in order.
+CREATE OR REPLACE FUNCTION LoadArchitecturalStepActions(p_ArchitecturalID integer)
+RETURNS TABLE (ID integer, ArcItemID integer, StageID integer, StepID integer, StepType integer, RefID integer, ActionDate timestamp, StepText text,
+  TemplateID integer, BatchID integer, StageName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.ID, a.ArcItemID, a.StageID, a.StepID, a.StepType, a.RefID, a.ActionDate, a.StepText, a.TemplateID, a.BatchID, s.StageName
+  FROM ArcStepActions a LEFT JOIN ArchitecturalStages s ON s.ID = a.StageID
+  WHERE a.ArcItemID = $1 AND NOT a.IsDeleted ORDER BY a.ActionDate, a.ID
+$$;
+
+-- The architectural bulk print and processing: "[GetNextArcBatch]" -> a new batch number for the step actions of one run (scalar).
+CREATE OR REPLACE FUNCTION GetNextArcBatch() RETURNS TABLE (BatchID integer)
+LANGUAGE sql AS $$ SELECT nextval('ArcBatchNumbers')::integer $$;
+
+
+-- frmArchitectural: "[Arc_RemoveStepAction] @ActionID, @RemoveItems, @UserID" takes a step taken on a request back; with
+-- RemoveItems also what it made (as frmArchitectural clears a stage's actions): the board member's approval or rejection,
+-- the letter's or attached document, the printed letter.
+CREATE OR REPLACE FUNCTION Arc_RemoveStepAction(p_ActionID integer, p_RemoveItems boolean, p_UserID integer) RETURNS TABLE (ID integer)
+LANGUAGE plpgsql AS $$
+DECLARE a ArcStepActions;
+BEGIN
+  UPDATE ArcStepActions x SET IsDeleted = true, ModifiedBy = p_UserID WHERE x.ID = p_ActionID RETURNING * INTO a;
+  IF coalesce(p_RemoveItems, false) AND coalesce(a.RefID, 0) <> 0 THEN
+    IF a.StepType IN (19, 56) THEN UPDATE Arc_BoardApprovals SET IsDeleted = true, ModifiedBy = p_UserID WHERE ApprovalID = a.RefID;
+    ELSIF a.StepType = 21 THEN UPDATE Arc_BoardRejections SET IsDeleted = true, ModifiedBy = p_UserID WHERE RejectionID = a.RefID;
+    ELSIF a.StepType IN (37, 38, 55) THEN UPDATE Documents SET IsDeleted = true WHERE DocumentID = a.RefID;
+    ELSIF a.StepType IN (32, 51) THEN UPDATE PrintedDocuments SET IsDeleted = true WHERE PDocID = a.RefID;
+    END IF;
+  END IF;
+  RETURN QUERY SELECT a.ID WHERE a.ID IS NOT NULL;
+END $$;
+
+-- frmArchitectural (clearing a stage's actions): "[ARC_ClearBoardApproval] @RefID, @UserID" drops the board member's
+-- approval; "[ARC_ClearDocument] @RefID, @UserID" the letter or document made; "[ARC_ClearPrintedLetter] @RefID, @UserID"
+-- the printed letter.
+CREATE OR REPLACE FUNCTION ARC_ClearBoardApproval(p_RefID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$ UPDATE Arc_BoardApprovals SET IsDeleted = true, ModifiedBy = $2 WHERE ApprovalID = $1 $$;
+CREATE OR REPLACE FUNCTION ARC_ClearDocument(p_RefID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$ UPDATE Documents SET IsDeleted = true WHERE DocumentID = $1 $$;
+CREATE OR REPLACE FUNCTION ARC_ClearPrintedLetter(p_RefID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$ UPDATE PrintedDocuments SET IsDeleted = true WHERE PDocID = $1 $$;
+
+-- ArcBoardApproval.Save: "[SaveArcBoardApproval]" / "[SaveArcBoardRejection]" (@NewID out) add (ID 0) or change a board
+-- member's approval or rejection of a request's step; IsDeleted flags it.
+CREATE OR REPLACE FUNCTION SaveArcBoardApproval(p_ApprovalID integer, p_ArcItemID integer, p_StageID integer, p_StepID integer, p_CContactID integer,
+  p_ApprovalDate timestamp, p_IsDeleted boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_ApprovalID, 0) > 0 THEN
+    UPDATE Arc_BoardApprovals SET ArcItemID = p_ArcItemID, StageID = p_StageID, StepID = p_StepID, CContactID = p_CContactID,
+      ApprovalDate = p_ApprovalDate, IsDeleted = coalesce(p_IsDeleted, false), ModifiedBy = p_UserID WHERE ApprovalID = p_ApprovalID;
+    NewID := p_ApprovalID;
+  ELSE
+    INSERT INTO Arc_BoardApprovals (ArcItemID, StageID, StepID, CContactID, ApprovalDate, IsDeleted, ModifiedBy)
+    VALUES (p_ArcItemID, p_StageID, p_StepID, p_CContactID, p_ApprovalDate, coalesce(p_IsDeleted, false), p_UserID) RETURNING ApprovalID INTO NewID;
+  END IF;
+END $$;
+CREATE OR REPLACE FUNCTION SaveArcBoardRejection(p_RejectionID integer, p_ArcItemID integer, p_StageID integer, p_StepID integer, p_CContactID integer,
+  p_RejectionDate timestamp, p_RejectionReason text, p_IsDeleted boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_RejectionID, 0) > 0 THEN
+    UPDATE Arc_BoardRejections SET ArcItemID = p_ArcItemID, StageID = p_StageID, StepID = p_StepID, CContactID = p_CContactID,
+      RejectionDate = p_RejectionDate, RejectionReason = p_RejectionReason, IsDeleted = coalesce(p_IsDeleted, false), ModifiedBy = p_UserID
+    WHERE RejectionID = p_RejectionID;
+    NewID := p_RejectionID;
+  ELSE
+    INSERT INTO Arc_BoardRejections (ArcItemID, StageID, StepID, CContactID, RejectionDate, RejectionReason, IsDeleted, ModifiedBy)
+    VALUES (p_ArcItemID, p_StageID, p_StepID, p_CContactID, p_RejectionDate, p_RejectionReason, coalesce(p_IsDeleted, false), p_UserID)
+    RETURNING RejectionID INTO NewID;
+  END IF;
+END $$;

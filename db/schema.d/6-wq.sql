@@ -98,3 +98,29 @@ CREATE TABLE IF NOT EXISTS ArcStatusTypes (StatusID serial PRIMARY KEY, StatusTy
 -- The documents of an architectural stage (ArchitecturalDocument; a step may send one).
 CREATE TABLE IF NOT EXISTS ArchitecturalDocuments (ID serial PRIMARY KEY, ProcessID integer, StageID integer, Description varchar(255),
   DocumentType varchar(255), FileName varchar(255), UniqueFileName varchar(255), ModifiedBy integer, IsDeleted boolean NOT NULL DEFAULT false);
+
+-- An architectural request's process, account, T-account, start, status and vendor (ArchitecturalItem.Save);
+-- CreatedByType 0: entered by the homeowner, 1: by a user. (The table stands in 9-work-queues-columns.sql too, which loads later.)
+CREATE TABLE IF NOT EXISTS ArchitecturalItems (ArchitecturalID serial PRIMARY KEY);
+ALTER TABLE ArchitecturalItems ADD COLUMN IF NOT EXISTS ProcessID integer;
+ALTER TABLE ArchitecturalItems ADD COLUMN IF NOT EXISTS TAcctID integer;
+ALTER TABLE ArchitecturalItems ADD COLUMN IF NOT EXISTS ProcessStartDate timestamp;
+ALTER TABLE ArchitecturalItems ADD COLUMN IF NOT EXISTS Status integer;
+ALTER TABLE ArchitecturalItems ADD COLUMN IF NOT EXISTS RequestTypeID integer;
+ALTER TABLE ArchitecturalItems ADD COLUMN IF NOT EXISTS PrimaryStatus integer NOT NULL DEFAULT -1;
+ALTER TABLE ArchitecturalItems ADD COLUMN IF NOT EXISTS VendorID integer;
+ALTER TABLE ArchitecturalItems ADD COLUMN IF NOT EXISTS CreatedByType integer NOT NULL DEFAULT 1;
+ALTER TABLE ArchitecturalItems ADD COLUMN IF NOT EXISTS CreatedBy integer;
+ALTER TABLE ArchitecturalItems ADD COLUMN IF NOT EXISTS ModifiedBy integer;
+
+-- The steps taken on an architectural request (ArcStepAction); the latest one's stage is the request's stage.
+CREATE TABLE IF NOT EXISTS ArcStepActions (ID serial PRIMARY KEY, ArcItemID integer, StageID integer, StepID integer, StepType integer,
+  StepText text, TemplateID integer, RefID integer, ActionDate timestamp, BatchID integer, ModifiedBy integer,
+  IsDeleted boolean NOT NULL DEFAULT false);
+CREATE SEQUENCE IF NOT EXISTS ArcBatchNumbers;
+
+-- Board members' approvals and rejections of a request's step (ArcBoardApproval; read by ArchitecturalItem.LoadVotes).
+CREATE TABLE IF NOT EXISTS Arc_BoardApprovals (ApprovalID serial PRIMARY KEY, ArcItemID integer, StageID integer, StepID integer,
+  CContactID integer, ApprovalDate timestamp, ModifiedBy integer, IsDeleted boolean NOT NULL DEFAULT false);
+CREATE TABLE IF NOT EXISTS Arc_BoardRejections (RejectionID serial PRIMARY KEY, ArcItemID integer, StageID integer, StepID integer,
+  CContactID integer, RejectionDate timestamp, RejectionReason text, ModifiedBy integer, IsDeleted boolean NOT NULL DEFAULT false);

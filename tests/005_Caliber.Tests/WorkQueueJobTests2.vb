@@ -60,8 +60,8 @@ Public Class WorkQueueJobTests2
     ' requests of another type.
     <Fact>
     Public Sub ASavedArchitecturalProcess_IsLoadedWithItsStageAndStep()
-        Dim er As String = ""
-        Dim p As New ArcClasses.ArchitecturalProcess(0, 0) With {.ProcessName = "Fence requests", .ProcessType = Common_Objects.NotificationProcess.NotificationProcessTypes.Architectural}
+        Dim er As String = "", fence = "Fence requests " & Guid.NewGuid().ToString("N")
+        Dim p As New ArcClasses.ArchitecturalProcess(0, 0) With {.ProcessName = fence, .ProcessType = Common_Objects.NotificationProcess.NotificationProcessTypes.Architectural}
         Assert.True(p.Save(er), er)
         Dim st As New ArcClasses.ArchitecturalStage(0, 0, 0) With {.ProcessID = p.ProcessID, .StageName = "Review", .NumberOfDays = 14, .AppliesToAll = False,
             .AppliesToTypes = New List(Of Integer) From {3}}
@@ -69,13 +69,53 @@ Public Class WorkQueueJobTests2
         Dim stp As New ArcClasses.ArcStep(st.StageID, 0) With {.StepText = "Send to the committee", .NotifyBoard = True}
         Assert.True(stp.Save(0, er), er)
 
-        Dim loaded = CType(LoadArcProcess("Fence requests", 0, 0).Stages.Cast(Of ArcClasses.ArchitecturalStage).Single(), ArcClasses.ArchitecturalStage)
+        Dim loaded = CType(LoadArcProcess(fence, 0, 0).Stages.Cast(Of ArcClasses.ArchitecturalStage).Single(), ArcClasses.ArchitecturalStage)
         Assert.Equal({"Review", "14"}, {loaded.StageName, CStr(loaded.NumberOfDays)})
         Assert.Equal({3}, loaded.AppliesToTypes)
         Dim steps = loaded.Steps
         Assert.Equal("Send to the committee", steps.Single().StepText)
         Assert.True(steps.Single().NotifyBoard)
-        Assert.Single(LoadArcProcess("Fence requests", 1, 3).Stages)
-        Assert.Empty(LoadArcProcess("Fence requests", 1, 4).Stages)
+        Assert.Single(LoadArcProcess(fence, 1, 3).Stages)
+        Assert.Empty(LoadArcProcess(fence, 1, 4).Stages)
+    End Sub
+
+    Private Function LoadArcItem(id As Integer) As Caliber.ArchitecturalItem
+        Dim er As String = "", ds As New DataSet
+        Dim prm = New OleDb.OleDbParameter() {AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, id, "@ArchitecturalID")}
+        Assert.True(mDB.Data.ExecuteSPFill("[LoadArchitecturalItem]", prm, "AI", ds, er), er)
+        Return New Caliber.ArchitecturalItem(ds.Tables("AI").Rows.Cast(Of DataRow).Single())
+    End Function
+
+    ' Architectural requests (frmArchitectural, the viewer): a request saved on a home starts in
+    ' the process's first stage; a step that advances it moves it to that step's stage, in the
+    ' request's load and in the viewer's list, and taking the step back returns it.
+    <Fact>
+    Public Sub AnArchitecturalRequest_FollowsTheStepsTakenOnIt()
+        Dim er As String = ""
+        Dim p As New ArcClasses.ArchitecturalProcess(0, 0) With {.ProcessName = "Gate requests " & Guid.NewGuid().ToString("N"), .ProcessType = Common_Objects.NotificationProcess.NotificationProcessTypes.Architectural}
+        Assert.True(p.Save(er), er)
+        Dim stages As New List(Of Integer)
+        For Each name In {"Submitted", "Committee"}
+            Dim st As New ArcClasses.ArchitecturalStage(0, 0, 0) With {.ProcessID = p.ProcessID, .StageName = name, .NumberOfDays = 10, .DisplayOrder = stages.Count}
+            Assert.True(st.Save(er), er)
+            stages.Add(st.StageID)
+        Next
+        Dim item As New Caliber.ArchitecturalItem() With {.ProcessID = p.ProcessID, .ClientID = 1, .GroupID = 1, .UnitID = 1, .ProcessStartDate = Today}
+        Assert.True(item.Save(er), er)
+        Assert.Equal(stages(0), LoadArcItem(item.ID).CurrentStageID)
+
+        Dim act As New ArcClasses.ArcStepAction() With {.ArcID = item.ID, .StageID = stages(1), .StepType = AlmeVo.Enums.ArcStepActions.AdvancedStage, .StepText = "Sent to the committee"}
+        Assert.True(act.Save(er, mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1), er)
+        Dim loaded = LoadArcItem(item.ID)
+        Assert.Equal(stages(1), loaded.CurrentStageID)
+        Assert.Equal("Sent to the committee", loaded.StepActions.Single().StepText)
+        Dim ds As New DataSet
+        Assert.True(mDB.Data.SelectFill("EXEC LoadArchitecturalItems 0, 0, 0, 1, 0, 1", "A", ds, er), er)
+        Assert.Equal("Committee", ds.Tables("A").Select("ArchitecturalID = " & item.ID).Single()("StageName"))
+
+        Dim prm = New OleDb.OleDbParameter() {AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, loaded.StepActions.Single().ID, "@ActionID"),
+            AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Boolean, False, "@RemoveItems"), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 1, "@UserID")}
+        Assert.True(mDB.Data.ExecuteSPFill("[Arc_RemoveStepAction]", prm, "Fees", New DataSet, er), er)
+        Assert.Equal(stages(0), LoadArcItem(item.ID).CurrentStageID)
     End Sub
 End Class
