@@ -1528,3 +1528,271 @@ BEGIN
     RETURNING RejectionID INTO NewID;
   END IF;
 END $$;
+
+-- ===== An architectural stage's fees, documents, required items and templates (ArchitecturalStage, CaliberStandards) =====
+
+-- ArchitecturalStage.LoadFees: "EXEC [LoadArchitecturalStageFees] <StageID>" -> the stage's fees.
+CREATE OR REPLACE FUNCTION LoadArchitecturalStageFees(p_StageID integer)
+RETURNS TABLE (FeeID integer, StageID integer, ProcessID integer, Amount numeric, Description varchar, FeeTypeID integer, FeeTypeName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT f.FeeID, f.StageID, f.ProcessID, f.Amount, f.Description, f.FeeTypeID, t.FeeTypeName::varchar
+  FROM ArchitecturalStageFees f LEFT JOIN ArchitecturalFeeTypes t ON t.FeeTypeID = f.FeeTypeID
+  WHERE f.StageID = $1 AND NOT f.IsDeleted ORDER BY f.FeeID
+$$;
+
+-- ArchitecturalFee.Save: "[SaveArchitecturalStageFee]" (@NewID out) adds (FeeID 0) or changes a stage's fee.
+CREATE OR REPLACE FUNCTION SaveArchitecturalStageFee(p_FeeID integer, p_StageID integer, p_ProcessID integer, p_Amount numeric, p_Description varchar,
+  p_FeeTypeID integer, p_IsDeleted boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_FeeID, 0) > 0 THEN
+    UPDATE ArchitecturalStageFees SET StageID = p_StageID, ProcessID = p_ProcessID, Amount = p_Amount, Description = p_Description,
+      FeeTypeID = p_FeeTypeID, IsDeleted = coalesce(p_IsDeleted, false), ModifiedBy = p_UserID WHERE FeeID = p_FeeID;
+    NewID := p_FeeID;
+  ELSE
+    INSERT INTO ArchitecturalStageFees (StageID, ProcessID, Amount, Description, FeeTypeID, IsDeleted, ModifiedBy)
+    VALUES (p_StageID, p_ProcessID, p_Amount, p_Description, p_FeeTypeID, coalesce(p_IsDeleted, false), p_UserID) RETURNING FeeID INTO NewID;
+  END IF;
+END $$;
+
+-- ArchitecturalFee.Save (an association's own fee): "[SaveArchitecturalStageFeePlaceHolder] @IsDeleted" (@FeeID out) makes
+-- the (deleted) master fee its override points at.
+CREATE OR REPLACE FUNCTION SaveArchitecturalStageFeePlaceHolder(p_IsDeleted boolean, OUT FeeID integer)
+LANGUAGE sql AS $$ INSERT INTO ArchitecturalStageFees (IsDeleted) VALUES (coalesce($1, true)) RETURNING FeeID $$;
+
+-- ArchitecturalFee.Save: "[SaveClientArchitecturalStageFee]" (@NewID out) adds (OverrideID 0) or changes an association's
+-- version of a stage's fee.
+CREATE OR REPLACE FUNCTION SaveClientArchitecturalStageFee(p_OverrideID integer, p_ClientID integer, p_FeeID integer, p_StageID integer,
+  p_ProcessID integer, p_Amount numeric, p_Description varchar, p_FeeTypeID integer, p_IsDeleted boolean, p_Excluded boolean, p_UserID integer,
+  OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_OverrideID, 0) > 0 THEN
+    UPDATE ClientArchitecturalStageFees SET ClientID = p_ClientID, FeeID = p_FeeID, StageID = p_StageID, ProcessID = p_ProcessID, Amount = p_Amount,
+      Description = p_Description, FeeTypeID = p_FeeTypeID, IsDeleted = coalesce(p_IsDeleted, false), Excluded = coalesce(p_Excluded, false),
+      ModifiedBy = p_UserID WHERE OverrideID = p_OverrideID;
+    NewID := p_OverrideID;
+  ELSE
+    INSERT INTO ClientArchitecturalStageFees (ClientID, FeeID, StageID, ProcessID, Amount, Description, FeeTypeID, IsDeleted, Excluded, ModifiedBy)
+    VALUES (p_ClientID, p_FeeID, p_StageID, p_ProcessID, p_Amount, p_Description, p_FeeTypeID, coalesce(p_IsDeleted, false),
+      coalesce(p_Excluded, false), p_UserID) RETURNING OverrideID INTO NewID;
+  END IF;
+END $$;
+
+-- CaliberStandards.LoadFees: "EXEC [LoadClientArchitecturalStageFees] <StageID>,<ClientID>" -> the stage's fees as the
+-- association has them: each master fee with its override (OverrideID 0: none), and the association's own fees.
+CREATE OR REPLACE FUNCTION LoadClientArchitecturalStageFees(p_StageID integer, p_ClientID integer)
+RETURNS TABLE (OverrideID integer, Excluded boolean, FeeID integer, StageID integer, ProcessID integer, Amount numeric, Description varchar,
+  FeeTypeID integer, FeeTypeName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(o.OverrideID, 0), coalesce(o.Excluded, false), f.FeeID, coalesce(o.StageID, f.StageID), coalesce(o.ProcessID, f.ProcessID),
+    coalesce(o.Amount, f.Amount), coalesce(o.Description, f.Description), coalesce(o.FeeTypeID, f.FeeTypeID), t.FeeTypeName::varchar
+  FROM ArchitecturalStageFees f
+    LEFT JOIN ClientArchitecturalStageFees o ON o.FeeID = f.FeeID AND o.ClientID = $2 AND NOT o.IsDeleted
+    LEFT JOIN ArchitecturalFeeTypes t ON t.FeeTypeID = coalesce(o.FeeTypeID, f.FeeTypeID)
+  WHERE (f.StageID = $1 OR o.StageID = $1) AND (NOT f.IsDeleted OR o.OverrideID IS NOT NULL)
+  ORDER BY f.FeeID
+$$;
+
+-- ArchitecturalStage.LoadArcDocs: "EXEC [LoadArchitecturalStageDocuments] <StageID>" -> the stage's documents.
+CREATE OR REPLACE FUNCTION LoadArchitecturalStageDocuments(p_StageID integer)
+RETURNS TABLE (ID integer, ProcessID integer, StageID integer, Description varchar, DocumentType varchar, FileName varchar, UniqueFileName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT d.ID, d.ProcessID, d.StageID, d.Description, d.DocumentType, d.FileName, d.UniqueFileName FROM ArchitecturalDocuments d
+  WHERE d.StageID = $1 AND NOT d.IsDeleted ORDER BY d.ID
+$$;
+
+-- ArchitecturalDocument.Save: "[SaveArchitecturalDocument]" (@NewID out) adds (ID 0) or changes a stage's document.
+CREATE OR REPLACE FUNCTION SaveArchitecturalDocument(p_ID integer, p_ProcessID integer, p_StageID integer, p_Description varchar, p_DocumentType varchar,
+  p_FileName varchar, p_UniqueFileName varchar, p_IsDeleted boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_ID, 0) > 0 THEN
+    UPDATE ArchitecturalDocuments SET ProcessID = p_ProcessID, StageID = p_StageID, Description = p_Description, DocumentType = p_DocumentType,
+      FileName = p_FileName, UniqueFileName = p_UniqueFileName, IsDeleted = coalesce(p_IsDeleted, false), ModifiedBy = p_UserID WHERE ID = p_ID;
+    NewID := p_ID;
+  ELSE
+    INSERT INTO ArchitecturalDocuments (ProcessID, StageID, Description, DocumentType, FileName, UniqueFileName, IsDeleted, ModifiedBy)
+    VALUES (p_ProcessID, p_StageID, p_Description, p_DocumentType, p_FileName, p_UniqueFileName, coalesce(p_IsDeleted, false), p_UserID)
+    RETURNING ID INTO NewID;
+  END IF;
+END $$;
+
+-- ArchitecturalDocument.Save: "[SaveClientArchitecturalDocument]" (@NewID out) adds (OverrideID 0) or changes an association's
+-- version of a stage's document.
+CREATE OR REPLACE FUNCTION SaveClientArchitecturalDocument(p_OverrideID integer, p_ClientID integer, p_DocID integer, p_StageID integer,
+  p_ProcessID integer, p_Description varchar, p_DocumentType varchar, p_FileName varchar, p_UniqueFileName varchar, p_IsDeleted boolean,
+  p_Excluded boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_OverrideID, 0) > 0 THEN
+    UPDATE ClientArchitecturalDocuments SET ClientID = p_ClientID, DocID = p_DocID, StageID = p_StageID, ProcessID = p_ProcessID,
+      Description = p_Description, DocumentType = p_DocumentType, FileName = p_FileName, UniqueFileName = p_UniqueFileName,
+      IsDeleted = coalesce(p_IsDeleted, false), Excluded = coalesce(p_Excluded, false), ModifiedBy = p_UserID WHERE OverrideID = p_OverrideID;
+    NewID := p_OverrideID;
+  ELSE
+    INSERT INTO ClientArchitecturalDocuments (ClientID, DocID, StageID, ProcessID, Description, DocumentType, FileName, UniqueFileName,
+      IsDeleted, Excluded, ModifiedBy)
+    VALUES (p_ClientID, p_DocID, p_StageID, p_ProcessID, p_Description, p_DocumentType, p_FileName, p_UniqueFileName,
+      coalesce(p_IsDeleted, false), coalesce(p_Excluded, false), p_UserID) RETURNING OverrideID INTO NewID;
+  END IF;
+END $$;
+
+-- CaliberStandards.LoadArcDocs: "EXEC [LoadClientArchitecturalStageDocuments] <StageID>,<ClientID>" -> the stage's documents
+-- as the association has them (each with its override; ClientBased: the association's own).
+CREATE OR REPLACE FUNCTION LoadClientArchitecturalStageDocuments(p_StageID integer, p_ClientID integer)
+RETURNS TABLE (OverrideID integer, Excluded boolean, ClientBased boolean, ID integer, ProcessID integer, StageID integer, Description varchar,
+  DocumentType varchar, FileName varchar, UniqueFileName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(o.OverrideID, 0), coalesce(o.Excluded, false), coalesce(d.IsDeleted AND o.OverrideID IS NOT NULL, false), d.ID,
+    coalesce(o.ProcessID, d.ProcessID), coalesce(o.StageID, d.StageID), coalesce(o.Description, d.Description), coalesce(o.DocumentType, d.DocumentType),
+    coalesce(o.FileName, d.FileName), coalesce(o.UniqueFileName, d.UniqueFileName)
+  FROM ArchitecturalDocuments d LEFT JOIN ClientArchitecturalDocuments o ON o.DocID = d.ID AND o.ClientID = $2 AND NOT o.IsDeleted
+  WHERE (d.StageID = $1 OR o.StageID = $1) AND (NOT d.IsDeleted OR o.OverrideID IS NOT NULL)
+  ORDER BY d.ID
+$$;
+
+-- ArchitecturalStage.LoadRequiredItems: "EXEC [LoadArchitecturalRequiredItems] <StageID>" -> what the homeowner must hand in at
+-- the stage.
+CREATE OR REPLACE FUNCTION LoadArchitecturalRequiredItems(p_StageID integer)
+RETURNS TABLE (RequiredItemID integer, StageID integer, ProcessID integer, ClientID integer, ItemText text)
+LANGUAGE sql STABLE AS $$
+  SELECT r.RequiredItemID, r.StageID, r.ProcessID, r.ClientID, r.ItemText FROM ArchitecturalRequiredItems r
+  WHERE r.StageID = $1 AND NOT r.IsDeleted AND r.ClientID = 0 ORDER BY r.RequiredItemID
+$$;
+
+-- ArchitecturalRequiredItem.Save: "SaveArchitecturalRequiredItem" (@NewID out) adds (RequiredItemID 0) or changes one.
+CREATE OR REPLACE FUNCTION SaveArchitecturalRequiredItem(p_RequiredItemID integer, p_ProcessID integer, p_StageID integer, p_ClientID integer,
+  p_ItemText text, p_IsDeleted boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_RequiredItemID, 0) > 0 THEN
+    UPDATE ArchitecturalRequiredItems SET ProcessID = p_ProcessID, StageID = p_StageID, ClientID = coalesce(p_ClientID, 0), ItemText = p_ItemText,
+      IsDeleted = coalesce(p_IsDeleted, false), ModifiedBy = p_UserID WHERE RequiredItemID = p_RequiredItemID;
+    NewID := p_RequiredItemID;
+  ELSE
+    INSERT INTO ArchitecturalRequiredItems (ProcessID, StageID, ClientID, ItemText, IsDeleted, ModifiedBy)
+    VALUES (p_ProcessID, p_StageID, coalesce(p_ClientID, 0), p_ItemText, coalesce(p_IsDeleted, false), p_UserID) RETURNING RequiredItemID INTO NewID;
+  END IF;
+END $$;
+
+-- ArchitecturalRequiredItem.Save: "[SaveClientArchitecturalRequiredItem]" (@NewID out) adds (OverrideID 0) or changes an
+-- association's version of a required item.
+CREATE OR REPLACE FUNCTION SaveClientArchitecturalRequiredItem(p_OverrideID integer, p_ClientID integer, p_RequiredItemID integer, p_StageID integer,
+  p_ItemText text, p_Excluded boolean, p_IsDeleted boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_OverrideID, 0) > 0 THEN
+    UPDATE ClientArchitecturalRequiredItems SET ClientID = p_ClientID, RequiredItemID = p_RequiredItemID, StageID = p_StageID, ItemText = p_ItemText,
+      Excluded = coalesce(p_Excluded, false), IsDeleted = coalesce(p_IsDeleted, false), ModifiedBy = p_UserID WHERE OverrideID = p_OverrideID;
+    NewID := p_OverrideID;
+  ELSE
+    INSERT INTO ClientArchitecturalRequiredItems (ClientID, RequiredItemID, StageID, ItemText, Excluded, IsDeleted, ModifiedBy)
+    VALUES (p_ClientID, p_RequiredItemID, p_StageID, p_ItemText, coalesce(p_Excluded, false), coalesce(p_IsDeleted, false), p_UserID)
+    RETURNING OverrideID INTO NewID;
+  END IF;
+END $$;
+
+-- CaliberStandards.LoadRequiredItems: "EXEC [LoadClientArchitecturalRequiredItems] <StageID>,<ClientID>" -> the stage's required
+-- items as the association has them (each with its override; ClientBased: the association's own).
+CREATE OR REPLACE FUNCTION LoadClientArchitecturalRequiredItems(p_StageID integer, p_ClientID integer)
+RETURNS TABLE (OverrideID integer, Excluded boolean, ClientBased boolean, RequiredItemID integer, StageID integer, ProcessID integer,
+  ClientID integer, ItemText text)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(o.OverrideID, 0), coalesce(o.Excluded, false), r.ClientID <> 0, r.RequiredItemID, r.StageID, r.ProcessID, $2,
+    coalesce(o.ItemText, r.ItemText)
+  FROM ArchitecturalRequiredItems r LEFT JOIN ClientArchitecturalRequiredItems o ON o.RequiredItemID = r.RequiredItemID AND o.ClientID = $2 AND NOT o.IsDeleted
+  WHERE r.StageID = $1 AND NOT r.IsDeleted AND r.ClientID IN (0, $2)
+  ORDER BY r.RequiredItemID
+$$;
+
+-- ArchitecturalStage / CaliberStandards templates: "EXEC [LoadArchitecturalStageTemplates] <StageID>" and "EXEC
+-- [LoadFullArchitecturalStageTemplates] <StageID>" -> the stage's letter templates (the full form with the template's row);
+-- "EXEC [LoadClientArchitecturalStageTemplates] <StageID>,<ClientID>" and the full form -> the association's own list when it
+-- has one, else the stage's (with Excluded); "EXEC ClearClientStageArcTemplates <ClientID>,<StageID>" drops the association's
+-- list; "[SaveClientArchitecturalStageTemplate] @ClientID, @ProcessID, @StageID, @TemplateID, @Excluded" adds a template to it
+-- (ClientID 0: the stage's own list).
+CREATE OR REPLACE FUNCTION LoadArchitecturalStageTemplates(p_StageID integer) RETURNS TABLE (TemplateID integer, StageID integer, ProcessID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT s.TemplateID, s.StageID, s.ProcessID FROM ArchitecturalStageTemplates s WHERE s.StageID = $1 AND s.ClientID = 0 AND NOT s.Excluded ORDER BY s.ID
+$$;
+CREATE OR REPLACE FUNCTION LoadFullArchitecturalStageTemplates(p_StageID integer)
+RETURNS TABLE (TemplateID integer, StageID integer, ProcessID integer, Name varchar, FileName varchar, UsageType integer, ClientID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT s.TemplateID, s.StageID, s.ProcessID, t.Name::varchar, t.FileName::varchar, t.UsageType, t.ClientID
+  FROM ArchitecturalStageTemplates s JOIN Templates t ON t.TemplateID = s.TemplateID
+  WHERE s.StageID = $1 AND s.ClientID = 0 AND NOT s.Excluded ORDER BY s.ID
+$$;
+CREATE OR REPLACE FUNCTION LoadClientArchitecturalStageTemplates(p_StageID integer, p_ClientID integer)
+RETURNS TABLE (OverrideID integer, Excluded boolean, TemplateID integer, StageID integer, ProcessID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT CASE WHEN s.ClientID = 0 THEN 0 ELSE s.ID END, s.Excluded, s.TemplateID, s.StageID, s.ProcessID FROM ArchitecturalStageTemplates s
+  WHERE s.StageID = $1 AND s.ClientID = CASE WHEN EXISTS (SELECT 1 FROM ArchitecturalStageTemplates c WHERE c.StageID = $1 AND c.ClientID = $2)
+                                             THEN $2 ELSE 0 END
+  ORDER BY s.ID
+$$;
+CREATE OR REPLACE FUNCTION LoadFullClientArchitecturalStageTemplates(p_StageID integer, p_ClientID integer)
+RETURNS TABLE (OverrideID integer, Excluded boolean, TemplateID integer, StageID integer, ProcessID integer, Name varchar, FileName varchar,
+  UsageType integer, ClientID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT c.OverrideID, c.Excluded, c.TemplateID, c.StageID, c.ProcessID, t.Name::varchar, t.FileName::varchar, t.UsageType, t.ClientID
+  FROM LoadClientArchitecturalStageTemplates($1, $2) c JOIN Templates t ON t.TemplateID = c.TemplateID
+$$;
+CREATE OR REPLACE FUNCTION ClearClientStageArcTemplates(p_ClientID integer, p_StageID integer) RETURNS void
+LANGUAGE sql AS $$ DELETE FROM ArchitecturalStageTemplates WHERE ClientID = coalesce($1, 0) AND StageID = $2 $$;
+CREATE OR REPLACE FUNCTION SaveClientArchitecturalStageTemplate(p_ClientID integer, p_ProcessID integer, p_StageID integer, p_TemplateID integer,
+  p_Excluded boolean) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO ArchitecturalStageTemplates (ClientID, ProcessID, StageID, TemplateID, Excluded) VALUES (coalesce($1, 0), $2, $3, $4, coalesce($5, false))
+$$;
+
+-- ===== A request's fees and actions =====
+
+-- ArchitecturalItem.LoadFees: "EXEC [LoadArchitecturalFees] <ArchitecturalID>" -> the fees charged on the request (the
+-- FeeCharged step actions and their AR transactions).
+CREATE OR REPLACE FUNCTION LoadArchitecturalFees(p_ArchitecturalID integer)
+RETURNS TABLE (FeeID integer, ArcItemID integer, PostingDate timestamp, Amount numeric, Description text, ARTransactionID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT a.ID, a.ArcItemID, t.PostingDate::timestamp, t.Amount, coalesce(t.Description::text, a.StepText), t.ARTransactionID
+  FROM ArcStepActions a JOIN ARTransactions t ON t.ARTransactionID = a.RefID
+  WHERE a.ArcItemID = $1 AND a.StepType = 7 AND NOT a.IsDeleted ORDER BY t.PostingDate, a.ID
+$$;
+
+-- ArcFee.Delete: "[DeleteArchitecturalFee] @FeeID, @UserID" takes the fee off the request (its transaction is reversed by
+-- the caller).
+CREATE OR REPLACE FUNCTION DeleteArchitecturalFee(p_FeeID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$ UPDATE ArcStepActions SET IsDeleted = true, ModifiedBy = $2 WHERE ID = $1 AND StepType = 7 $$;
+
+-- ArchitecturalAction.Save: "[SaveArchitecturalAction]" (@NewID out) adds (ArchitecturalActionID 0) or changes what was done on
+-- a request.
+CREATE OR REPLACE FUNCTION SaveArchitecturalAction(p_ArchitecturalActionID integer, p_ArchitecturalID integer, p_Action text, p_ActionDate timestamp,
+  p_ActionType integer, p_StageID integer, p_TemplateID integer, p_DocID integer, p_FeeID integer, p_RequiredItemID integer, p_IsDeleted boolean,
+  p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_ArchitecturalActionID, 0) > 0 THEN
+    UPDATE ArchitecturalActions SET ArchitecturalID = p_ArchitecturalID, Action = p_Action, ActionDate = p_ActionDate, ActionType = p_ActionType,
+      StageID = p_StageID, TemplateID = p_TemplateID, DocID = p_DocID, FeeID = p_FeeID, RequiredItemID = p_RequiredItemID,
+      IsDeleted = coalesce(p_IsDeleted, false) WHERE ArchitecturalActionID = p_ArchitecturalActionID;
+    NewID := p_ArchitecturalActionID;
+  ELSE
+    INSERT INTO ArchitecturalActions (ArchitecturalID, Action, ActionDate, ActionType, StageID, TemplateID, DocID, FeeID, RequiredItemID, IsDeleted, CreatedBy)
+    VALUES (p_ArchitecturalID, p_Action, p_ActionDate, p_ActionType, p_StageID, p_TemplateID, p_DocID, p_FeeID, p_RequiredItemID,
+      coalesce(p_IsDeleted, false), p_UserID) RETURNING ArchitecturalActionID INTO NewID;
+  END IF;
+END $$;
+
+-- ArchitecturalItem.LoadActions: "EXEC LoadArchitecturalActions <ArchitecturalID>" -> what was done on the request, with the
+-- names of its template, document, fee (the step that charged it) and required item, and its author.
+CREATE OR REPLACE FUNCTION LoadArchitecturalActions(p_ArchitecturalID integer)
+RETURNS TABLE (ArchitecturalActionID integer, ArchitecturalID integer, Action text, ActionDate timestamp, ActionType integer, StageID integer,
+  TemplateID integer, TemplateName varchar, DocID integer, DocName varchar, FeeID integer, FeeName text, FeeAmount numeric, RequiredItemID integer,
+  RequiredItemName text, AuthorName text)
+LANGUAGE sql STABLE AS $$
+  SELECT a.ArchitecturalActionID, a.ArchitecturalID, a.Action, a.ActionDate, a.ActionType, a.StageID, a.TemplateID, t.Name::varchar, a.DocID,
+    d.Description, a.FeeID, s.StepText, s.FeeAmount, a.RequiredItemID, r.ItemText, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, ''))
+  FROM ArchitecturalActions a LEFT JOIN Templates t ON t.TemplateID = a.TemplateID LEFT JOIN ArchitecturalDocuments d ON d.ID = a.DocID
+    LEFT JOIN ArcSteps s ON s.StepID = a.FeeID LEFT JOIN ArchitecturalRequiredItems r ON r.RequiredItemID = a.RequiredItemID
+    LEFT JOIN Employees e ON e.EmployeeID = a.CreatedBy
+  WHERE a.ArchitecturalID = $1 AND NOT a.IsDeleted ORDER BY a.ActionDate, a.ArchitecturalActionID
+$$;

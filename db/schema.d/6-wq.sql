@@ -124,3 +124,27 @@ CREATE TABLE IF NOT EXISTS Arc_BoardApprovals (ApprovalID serial PRIMARY KEY, Ar
   CContactID integer, ApprovalDate timestamp, ModifiedBy integer, IsDeleted boolean NOT NULL DEFAULT false);
 CREATE TABLE IF NOT EXISTS Arc_BoardRejections (RejectionID serial PRIMARY KEY, ArcItemID integer, StageID integer, StepID integer,
   CContactID integer, RejectionDate timestamp, RejectionReason text, ModifiedBy integer, IsDeleted boolean NOT NULL DEFAULT false);
+
+-- What a stage of an architectural process carries, for all associations and as an association's own version (an
+-- override: changed or Excluded; an association's own item has a deleted placeholder as its master): fees, documents
+-- (with the file: DocBlob), required items, letter templates (ClientID 0: all).
+CREATE TABLE IF NOT EXISTS ArchitecturalStageFees (FeeID serial PRIMARY KEY, StageID integer, ProcessID integer, Amount numeric(19,4),
+  Description varchar(255), FeeTypeID integer, ModifiedBy integer, IsDeleted boolean NOT NULL DEFAULT false);
+CREATE TABLE IF NOT EXISTS ClientArchitecturalStageFees (OverrideID serial PRIMARY KEY, ClientID integer, FeeID integer, StageID integer,
+  ProcessID integer, Amount numeric(19,4), Description varchar(255), FeeTypeID integer, Excluded boolean NOT NULL DEFAULT false,
+  ModifiedBy integer, IsDeleted boolean NOT NULL DEFAULT false);
+ALTER TABLE ArchitecturalDocuments ADD COLUMN IF NOT EXISTS DocBlob bytea;
+CREATE TABLE IF NOT EXISTS ClientArchitecturalDocuments (OverrideID serial PRIMARY KEY, ClientID integer, DocID integer, StageID integer,
+  ProcessID integer, Description varchar(255), DocumentType varchar(255), FileName varchar(255), UniqueFileName varchar(255),
+  Excluded boolean NOT NULL DEFAULT false, ModifiedBy integer, IsDeleted boolean NOT NULL DEFAULT false);
+CREATE TABLE IF NOT EXISTS ArchitecturalRequiredItems (RequiredItemID serial PRIMARY KEY, ProcessID integer, StageID integer,
+  ClientID integer NOT NULL DEFAULT 0, ItemText text, ModifiedBy integer, IsDeleted boolean NOT NULL DEFAULT false);
+CREATE TABLE IF NOT EXISTS ClientArchitecturalRequiredItems (OverrideID serial PRIMARY KEY, ClientID integer, RequiredItemID integer,
+  StageID integer, ItemText text, Excluded boolean NOT NULL DEFAULT false, ModifiedBy integer, IsDeleted boolean NOT NULL DEFAULT false);
+CREATE TABLE IF NOT EXISTS ArchitecturalStageTemplates (ID serial PRIMARY KEY, ClientID integer NOT NULL DEFAULT 0, ProcessID integer,
+  StageID integer, TemplateID integer, Excluded boolean NOT NULL DEFAULT false);
+
+-- The older list of what was done on a request (ArchitecturalAction).
+CREATE TABLE IF NOT EXISTS ArchitecturalActions (ArchitecturalActionID serial PRIMARY KEY, ArchitecturalID integer, Action text,
+  ActionDate timestamp, ActionType integer, StageID integer, TemplateID integer, DocID integer, FeeID integer, RequiredItemID integer,
+  CreatedBy integer, IsDeleted boolean NOT NULL DEFAULT false);

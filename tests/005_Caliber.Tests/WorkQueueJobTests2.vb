@@ -118,4 +118,27 @@ Public Class WorkQueueJobTests2
         Assert.True(mDB.Data.ExecuteSPFill("[Arc_RemoveStepAction]", prm, "Fees", New DataSet, er), er)
         Assert.Equal(stages(0), LoadArcItem(item.ID).CurrentStageID)
     End Sub
+
+    ' Architectural stage setup and an association's own settings (frmConfigClientArchitectural):
+    ' a stage's fee is the association's at its own amount once overridden, and a fee the
+    ' association adds is its alone.
+    <Fact>
+    Public Sub AStageFee_TakesTheAssociationsOverride()
+        Dim er As String = ""
+        Dim st As New ArcClasses.ArchitecturalStage(0, 0, 0) With {.StageName = "Review fee"}
+        Assert.True(st.Save(er), er)
+        Dim fee As New ArcClasses.ArchitecturalFee() With {.StageID = st.StageID, .Amount = 50D, .Description = "Review"}
+        Assert.True(fee.Save(er), er)
+        Dim own As New ArcClasses.ArchitecturalFee() With {.ClientID = 1, .StageID = st.StageID, .Amount = 20D, .Description = "Inspection", .OverrideID = -1}
+        Assert.True(own.Save(er), er)
+        Dim changed As New ArcClasses.ArchitecturalFee() With {.ClientID = 1, .FeeID = fee.FeeID, .StageID = st.StageID, .Amount = 75D, .Description = "Review", .OverrideID = -1}
+        Assert.True(changed.Save(er), er)
+
+        Dim fees = Function(client As Integer) New ArcClasses.ArchitecturalStageOverride(client, st.StageID).Fees.Cast(Of ArcClasses.ArchitecturalFee).
+            Select(Function(f) f.Description & " " & f.Amount.ToString("0")).ToArray()
+        Assert.Equal({"Review 75", "Inspection 20"}, fees(1))
+        Assert.Equal({"Review 50"}, fees(2))
+        Assert.True(st.LoadFees(er), er)
+        Assert.Equal({"Review"}, st.Fees.Cast(Of ArcClasses.ArchitecturalFee).Select(Function(f) f.Description).ToArray())
+    End Sub
 End Class
