@@ -1796,3 +1796,86 @@ LANGUAGE sql STABLE AS $$
     LEFT JOIN Employees e ON e.EmployeeID = a.CreatedBy
   WHERE a.ArchitecturalID = $1 AND NOT a.IsDeleted ORDER BY a.ActionDate, a.ArchitecturalActionID
 $$;
+
+-- ===== An association's architectural settings (frmConfigClientArchitectural, ArchitecturalProcessing) =====
+
+-- "EXEC [LoadClientArchitecturalSettingsByClient] <ClientID>" -> the association's posting code for each fee type.
+CREATE OR REPLACE FUNCTION LoadClientArchitecturalSettingsByClient(p_ClientID integer)
+RETURNS TABLE (ClientID integer, FeeTypeID integer, PostingCodeID integer, FeeTypeName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT s.ClientID, s.FeeTypeID, s.PostingCodeID, f.FeeTypeName::varchar FROM ClientArchitecturalFeeTypeSettings s
+  LEFT JOIN ArchitecturalFeeTypes f ON f.FeeTypeID = s.FeeTypeID WHERE s.ClientID = $1 ORDER BY s.FeeTypeID
+$$;
+
+-- "EXEC [LoadArchitecturalClientSettings] <ClientID>" -> the architectural processes the association uses.
+CREATE OR REPLACE FUNCTION LoadArchitecturalClientSettings(p_ClientID integer) RETURNS TABLE (ClientID integer, ProcessID integer, ProcessName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.ClientID, a.ProcessID, p.ProcessName::varchar FROM ClientArchitecturalAssignments a LEFT JOIN NotificationProcesses p ON p.ProcessID = a.ProcessID
+  WHERE a.ClientID = $1 ORDER BY a.ProcessID
+$$;
+
+-- "EXEC [LoadClientArchitecturalOverrides] <ClientID>" -> the association's own stage settings.
+CREATE OR REPLACE FUNCTION LoadClientArchitecturalOverrides(p_ClientID integer)
+RETURNS TABLE (OverrideID integer, ClientID integer, ProcessID integer, StageID integer, Duration integer, DisplayOrder integer, AutoAdvance boolean,
+  AutoApprove boolean, AutoReject boolean, Excluded boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT o.OverrideID, o.ClientID, o.ProcessID, o.StageID, o.Duration, o.DisplayOrder, o.AutoAdvance, o.AutoApprove, o.AutoReject, o.Excluded
+  FROM ClientArchitecturalStageOverrides o WHERE o.ClientID = $1 AND NOT o.IsDeleted ORDER BY o.StageID, o.OverrideID
+$$;
+
+-- ArchitecturalStageOverride.Save: "SaveArchitecturalOverride" (@NewID out) adds (OverrideID 0) or changes an association's stage settings.
+CREATE OR REPLACE FUNCTION SaveArchitecturalOverride(p_OverrideID integer, p_ClientID integer, p_ProcessID integer, p_StageID integer, p_Duration integer,
+  p_AutoAdvance boolean, p_AutoApprove boolean, p_AutoReject boolean, p_DisplayOrder integer, p_Excluded boolean, p_IsDeleted boolean, p_UserID integer,
+  OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_OverrideID, 0) > 0 THEN
+    UPDATE ClientArchitecturalStageOverrides SET ClientID = p_ClientID, ProcessID = p_ProcessID, StageID = p_StageID, Duration = p_Duration,
+      AutoAdvance = coalesce(p_AutoAdvance, false), AutoApprove = coalesce(p_AutoApprove, false), AutoReject = coalesce(p_AutoReject, false),
+      DisplayOrder = p_DisplayOrder, Excluded = coalesce(p_Excluded, false), IsDeleted = coalesce(p_IsDeleted, false), ModifiedBy = p_UserID
+    WHERE OverrideID = p_OverrideID;
+    NewID := p_OverrideID;
+  ELSE
+    INSERT INTO ClientArchitecturalStageOverrides (ClientID, ProcessID, StageID, Duration, AutoAdvance, AutoApprove, AutoReject, DisplayOrder, Excluded,
+      IsDeleted, ModifiedBy)
+    VALUES (p_ClientID, p_ProcessID, p_StageID, p_Duration, coalesce(p_AutoAdvance, false), coalesce(p_AutoApprove, false), coalesce(p_AutoReject, false),
+      p_DisplayOrder, coalesce(p_Excluded, false), coalesce(p_IsDeleted, false), p_UserID) RETURNING OverrideID INTO NewID;
+  END IF;
+END $$;
+
+-- "EXEC [LoadClientArchitecturalAppliesToTypes] <ClientID>,<ProcessID>" -> the association's choice of request types for the
+-- process (TypeID, Excluded); "EXEC [LoadAllClientArchitecturalAppliesToTypes] <ClientID>" -> for all its processes.
+CREATE OR REPLACE FUNCTION LoadClientArchitecturalAppliesToTypes(p_ClientID integer, p_ProcessID integer)
+RETURNS TABLE (OverrideID integer, ProcessID integer, ClientID integer, TypeID integer, Excluded boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT o.OverrideID, o.ProcessID, o.ClientID, o.TypeID, o.Excluded FROM ClientArchitecturalTypeOverrides o
+  WHERE o.ClientID = $1 AND o.ProcessID = $2 AND NOT o.IsDeleted ORDER BY o.TypeID
+$$;
+CREATE OR REPLACE FUNCTION LoadAllClientArchitecturalAppliesToTypes(p_ClientID integer)
+RETURNS TABLE (OverrideID integer, ProcessID integer, ClientID integer, TypeID integer, Excluded boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT o.OverrideID, o.ProcessID, o.ClientID, o.TypeID, o.Excluded FROM ClientArchitecturalTypeOverrides o
+  WHERE o.ClientID = $1 AND NOT o.IsDeleted ORDER BY o.ProcessID, o.TypeID
+$$;
+
+-- frmArchitecturalProcessSelector: "EXEC [LoadAllArchitecturalProcess_Types]" -> the request types of every process (ProcessID, TypeID).
+CREATE OR REPLACE FUNCTION LoadAllArchitecturalProcess_Types() RETURNS TABLE (ProcessID integer, TypeID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT l.ProcessID, l.TypeID FROM ArcProcessTypeLinks l JOIN NotificationProcesses p ON p.ProcessID = l.ProcessID AND NOT p.IsDeleted
+  ORDER BY l.ProcessID, l.TypeID
+$$;
+
+-- ArcTypeOverride.Save: "[SaveClientArchitecturalType] @OverrideID, @ProcessID, @ClientID, @TypeID, @Excluded, @IsDeleted" (flags
+-- as 1/0) keeps whether the association's request type takes the process.
+CREATE OR REPLACE FUNCTION SaveClientArchitecturalType(p_OverrideID integer, p_ProcessID integer, p_ClientID integer, p_TypeID integer,
+  p_Excluded integer, p_IsDeleted integer) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE ClientArchitecturalTypeOverrides SET Excluded = coalesce(p_Excluded, 0) <> 0, IsDeleted = coalesce(p_IsDeleted, 0) <> 0
+  WHERE (coalesce(p_OverrideID, 0) > 0 AND OverrideID = p_OverrideID)
+     OR (coalesce(p_OverrideID, 0) <= 0 AND ProcessID = p_ProcessID AND ClientID = p_ClientID AND TypeID = p_TypeID);
+  IF NOT FOUND THEN
+    INSERT INTO ClientArchitecturalTypeOverrides (ProcessID, ClientID, TypeID, Excluded, IsDeleted)
+    VALUES (p_ProcessID, p_ClientID, p_TypeID, coalesce(p_Excluded, 0) <> 0, coalesce(p_IsDeleted, 0) <> 0);
+  END IF;
+END $$;

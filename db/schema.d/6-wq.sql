@@ -148,3 +148,11 @@ CREATE TABLE IF NOT EXISTS ArchitecturalStageTemplates (ID serial PRIMARY KEY, C
 CREATE TABLE IF NOT EXISTS ArchitecturalActions (ArchitecturalActionID serial PRIMARY KEY, ArchitecturalID integer, Action text,
   ActionDate timestamp, ActionType integer, StageID integer, TemplateID integer, DocID integer, FeeID integer, RequiredItemID integer,
   CreatedBy integer, IsDeleted boolean NOT NULL DEFAULT false);
+
+-- An association's own version of an architectural process: a stage's settings or its exclusion, and whether a request type
+-- takes the process (frmConfigClientArchitectural).
+CREATE TABLE IF NOT EXISTS ClientArchitecturalStageOverrides (OverrideID serial PRIMARY KEY, ClientID integer, ProcessID integer, StageID integer,
+  Duration integer, AutoAdvance boolean NOT NULL DEFAULT false, AutoApprove boolean NOT NULL DEFAULT false, AutoReject boolean NOT NULL DEFAULT false,
+  DisplayOrder integer, Excluded boolean NOT NULL DEFAULT false, ModifiedBy integer, IsDeleted boolean NOT NULL DEFAULT false);
+CREATE TABLE IF NOT EXISTS ClientArchitecturalTypeOverrides (OverrideID serial PRIMARY KEY, ProcessID integer, ClientID integer, TypeID integer,
+  Excluded boolean NOT NULL DEFAULT false, IsDeleted boolean NOT NULL DEFAULT false);

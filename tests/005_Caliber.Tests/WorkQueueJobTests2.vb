@@ -141,4 +141,25 @@ Public Class WorkQueueJobTests2
         Assert.True(st.LoadFees(er), er)
         Assert.Equal({"Review"}, st.Fees.Cast(Of ArcClasses.ArchitecturalFee).Select(Function(f) f.Description).ToArray())
     End Sub
+
+    ' An association's architectural settings (frmConfigClientArchitectural): a request type it
+    ' leaves out of a process and a stage's own duration are what its settings read back; a
+    ' second save of the type changes the one choice.
+    <Fact>
+    Public Sub AnAssociationsArchitecturalSettings_AreReadBack()
+        Dim er As String = "", ds As New DataSet
+        Dim ovr As New Caliber.ArcTypeOverride()
+        Assert.True(ovr.Save(40, 2, 3, True, False, er), er)
+        Assert.True(ovr.Save(40, 2, 3, False, False, er), er)
+        Assert.True(ovr.Save(40, 2, 4, True, False, er), er)
+        Assert.True(mDB.Data.SelectFill("EXEC [LoadClientArchitecturalAppliesToTypes] 2, 40", "T", ds, er), er)
+        Assert.Equal({"3 False", "4 True"}, ds.Tables("T").Rows.Cast(Of DataRow).Select(Function(r) r("TypeID").ToString() & " " & r("Excluded").ToString()).ToArray())
+
+        Dim stage As New ArcClasses.ArchitecturalStageOverride(2, 41) With {.ProcessID = 40, .NumberOfDays = 21, .Excluded = True}
+        Assert.True(stage.Save(er), er)
+        Assert.True(mDB.Data.SelectFill("EXEC [LoadClientArchitecturalOverrides] 2", "O", ds, er), er)
+        Dim back As New ArcClasses.ArchitecturalStageOverride(ds.Tables("O").Select("StageID = 41").Last())
+        Assert.Equal({21, stage.OverrideID}, {back.NumberOfDays, back.OverrideID})
+        Assert.True(back.Excluded)
+    End Sub
 End Class
