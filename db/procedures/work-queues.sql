@@ -1231,6 +1231,16 @@ BEGIN
   END IF;
 END $$;
 
+-- The steps with the names of their fee type, template and document (LoadArcSteps, LoadArcStep).
+DROP VIEW IF EXISTS ArcStepDetail CASCADE;
+CREATE VIEW ArcStepDetail AS
+  SELECT s.StepID, s.StepType, s.StepText, s.StepLongText, s.NotifyMgmtCo, s.NotifyOwner, s.NotifyBoard, s.RequiresPrior, s.SendLetter,
+    s.TemplateID, s.SendDocument, s.DocumentID, s.ApprovalCount, s.BoardApprovalOption, s.RequiresVerification, s.IsDeleted, s.StageID,
+    s.DisplayOrder, s.FeeAmount, s.FeeType, s.ReqDesc, s.ReqLongDesc, f.FeeTypeName, t.Name AS TemplateName, d.Description AS DocumentName,
+    d.FileName AS DocumentFileName, s.ResponsibleParty, s.CustomStep, s.ArcItemID, s.ClientID, s.AppliesToAll, s.OwnerTemplate, s.BoardTemplate
+  FROM ArcSteps s LEFT JOIN ArchitecturalFeeTypes f ON f.FeeTypeID = s.FeeType LEFT JOIN Templates t ON t.TemplateID = s.TemplateID
+    LEFT JOIN ArchitecturalDocuments d ON d.ID = s.DocumentID;
+
 -- ArchitecturalStage.LoadSteps: "[LoadArcSteps] @StageID, @ClientID, @ArcItemID" -> two tables, handed over as cursors: the
 -- stage's steps as the association (and request) sees them (the shared ones not left out for it, and its own copies),
 -- with the names of their fee type, template and document; and the request types each applies to (StepID, ClientID,
@@ -1241,12 +1251,7 @@ BEGIN
   IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadarcsteps_steps') THEN EXECUTE 'CLOSE loadarcsteps_steps'; END IF;
   IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadarcsteps_types') THEN EXECUTE 'CLOSE loadarcsteps_types'; END IF;
   EXECUTE 'DECLARE loadarcsteps_steps CURSOR WITH HOLD FOR
-    SELECT s.StepID, s.StepType, s.StepText, s.StepLongText, s.NotifyMgmtCo, s.NotifyOwner, s.NotifyBoard, s.RequiresPrior, s.SendLetter,
-      s.TemplateID, s.SendDocument, s.DocumentID, s.ApprovalCount, s.BoardApprovalOption, s.RequiresVerification, s.IsDeleted, s.StageID,
-      s.DisplayOrder, s.FeeAmount, s.FeeType, s.ReqDesc, s.ReqLongDesc, f.FeeTypeName, t.Name AS TemplateName, d.Description AS DocumentName,
-      d.FileName AS DocumentFileName, s.ResponsibleParty, s.CustomStep, s.ArcItemID, s.ClientID, s.AppliesToAll, s.OwnerTemplate, s.BoardTemplate
-    FROM ArcSteps s LEFT JOIN ArchitecturalFeeTypes f ON f.FeeTypeID = s.FeeType LEFT JOIN Templates t ON t.TemplateID = s.TemplateID
-      LEFT JOIN ArchitecturalDocuments d ON d.ID = s.DocumentID
+    SELECT s.* FROM ArcStepDetail s
     WHERE s.StageID = $1 AND NOT s.IsDeleted
       AND (s.ClientID = 0 OR s.ClientID = $2) AND (s.ArcItemID = 0 OR s.ArcItemID = $3)
       AND NOT EXISTS (SELECT 1 FROM ArcStepOverrides o WHERE o.StepID = s.StepID AND NOT o.IsDeleted AND o.ClientID = $2 AND $2 <> 0
@@ -1879,3 +1884,65 @@ BEGIN
     VALUES (p_ProcessID, p_ClientID, p_TypeID, coalesce(p_Excluded, 0) <> 0, coalesce(p_IsDeleted, 0) <> 0);
   END IF;
 END $$;
+
+-- ===== Who an architectural request's notices go to =====
+
+-- ArchitecturalProcessing / frmArchitectural: "[GetArcNotificationContacts] @UnitAccountID" and "[SM_GetArcNotificationContacts]
+-- @UnitAccountID" -> the account's owners with their e-mail addresses (Emails, ';'-joined) and names.
+CREATE OR REPLACE FUNCTION GetArcNotificationContacts(p_UnitAccountID integer) RETURNS TABLE (ContactID integer, DisplayName varchar, Emails text)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ContactID, c.DisplayName::varchar, concat_ws(';', nullif(trim(c.Email1), ''), nullif(trim(c.Email2), ''))
+  FROM LinkContactToUnitAccount l JOIN Contacts c ON c.ContactID = l.ContactID
+  WHERE l.UnitAccountID = $1 ORDER BY l.IsPrimary DESC, c.ContactID
+$$;
+CREATE OR REPLACE FUNCTION SM_GetArcNotificationContacts(p_UnitAccountID integer) RETURNS TABLE (ContactID integer, DisplayName varchar, Emails text)
+LANGUAGE sql STABLE AS $$ SELECT * FROM GetArcNotificationContacts($1) $$;
+
+-- "[GetClientContactNotificationRecipients] @RefType, @RefID" -> the architectural committee members (the association's contact
+-- groups marked ArcCommittee) of the request RefID's association, with their first two e-mail addresses.
+CREATE OR REPLACE FUNCTION GetClientContactNotificationRecipients(p_RefType integer, p_RefID integer)
+RETURNS TABLE (ClientContactID integer, Name varchar, Email1 varchar, Email2 varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT cc.ClientContactID, cc.Name::varchar,
+    (SELECT e.Email::varchar FROM Emails e WHERE e.RefType = 25 AND e.RefID = cc.ClientContactID AND NOT e.IsDeleted ORDER BY e.IsPrimary DESC, e.EmailID LIMIT 1),
+    (SELECT e.Email::varchar FROM Emails e WHERE e.RefType = 25 AND e.RefID = cc.ClientContactID AND NOT e.IsDeleted ORDER BY e.IsPrimary DESC, e.EmailID OFFSET 1 LIMIT 1)
+  FROM ClientContacts cc
+  WHERE cc.ClientContactID IN (SELECT l.ContactID FROM LinkContactToContactGroup l JOIN ContactGroups g ON g.GroupID = l.ContactGroupID
+                               WHERE g.ArcCommittee AND NOT g.IsDeleted AND NOT l.IsDeleted
+                                 AND g.ClientID = (SELECT a.ClientID FROM ArchitecturalItems a WHERE a.ArchitecturalID = $2))
+  ORDER BY cc.Name
+$$;
+
+-- frmBoardApprovalOptions: "[LoadArcClientContacts] @ClientID, @ArcOnly" -> the association's contacts (ArcOnly: only the
+-- architectural committee members) (ClientContactID, ContactName).
+CREATE OR REPLACE FUNCTION LoadArcClientContacts(p_ClientID integer, p_ArcOnly boolean) RETURNS TABLE (ClientContactID integer, ContactName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT cc.ClientContactID, cc.Name::varchar FROM ClientContacts cc
+  WHERE cc.ClientID = $1 AND NOT coalesce(cc.IsDeleted, false)
+    AND (NOT coalesce($2, false) OR cc.ClientContactID IN (SELECT l.ContactID FROM LinkContactToContactGroup l JOIN ContactGroups g ON g.GroupID = l.ContactGroupID
+                                                          WHERE g.ClientID = $1 AND g.ArcCommittee AND NOT g.IsDeleted AND NOT l.IsDeleted))
+  ORDER BY cc.Name
+$$;
+
+-- frmArchitectural (a printed letter's step): "[LoadArcStep] @StepID" -> the step.
+CREATE OR REPLACE FUNCTION LoadArcStep(p_StepID integer) RETURNS SETOF ArcStepDetail
+LANGUAGE sql STABLE AS $$ SELECT * FROM ArcStepDetail s WHERE s.StepID = $1 $$;
+
+-- frmArchitectural: "EXEC [GetARTransactionFromID] <ARTransactionID>" -> the AR transaction (a fee charged on the request).
+CREATE OR REPLACE FUNCTION GetARTransactionFromID(p_ARTransactionID integer) RETURNS SETOF ARTransactionDetail
+LANGUAGE sql STABLE AS $$ SELECT * FROM ARTransactionDetail a WHERE a.ARTransactionID = $1 $$;
+
+-- ArchitecturalProcessing: "EXEC LoadPostingCode <PostingCodeID>" -> the posting code a fee is charged with.
+CREATE OR REPLACE FUNCTION LoadPostingCode(p_PostingCodeID integer) RETURNS SETOF PostingCodeDetail
+LANGUAGE sql STABLE AS $$ SELECT * FROM PostingCodeDetail pc WHERE pc.PostingCodeID = $1 $$;
+
+-- ArchitecturalItem.LoadPrintedDocuments: "EXEC [LoadArchitecturalPrintedDocument] <ArchitecturalID>" -> the letters printed for the
+-- request (the step actions whose RefID is a printed document: PDOCID, the template's Name, the action's text as DisplayName).
+CREATE OR REPLACE FUNCTION LoadArchitecturalPrintedDocument(p_ArchitecturalID integer)
+RETURNS TABLE (PDOCID integer, Name varchar, DisplayName text, ActionDate timestamp, TemplateID integer, StepID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT p.PDocID, t.Name::varchar, a.StepText, a.ActionDate, p.TemplateID, a.StepID
+  FROM ArcStepActions a JOIN PrintedDocuments p ON p.PDocID = a.RefID AND NOT coalesce(p.IsDeleted, false)
+    LEFT JOIN Templates t ON t.TemplateID = p.TemplateID
+  WHERE a.ArcItemID = $1 AND NOT a.IsDeleted AND a.StepType IN (3, 9, 15, 32, 38, 51) ORDER BY a.ActionDate, a.ID
+$$;
