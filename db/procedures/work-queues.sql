@@ -1946,3 +1946,35 @@ LANGUAGE sql STABLE AS $$
     LEFT JOIN Templates t ON t.TemplateID = p.TemplateID
   WHERE a.ArcItemID = $1 AND NOT a.IsDeleted AND a.StepType IN (3, 9, 15, 32, 38, 51) ORDER BY a.ActionDate, a.ID
 $$;
+
+-- 062 frmSelectTemplate: "EXEC ARC_LoadArchitecturalTemplates" -> the architectural letter templates (usage 4) (TemplateID, Name).
+CREATE OR REPLACE FUNCTION ARC_LoadArchitecturalTemplates() RETURNS TABLE (TemplateID integer, Name varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT t.TemplateID, t.Name::varchar FROM Templates t WHERE t.UsageType = 4 AND NOT t.IsDeleted ORDER BY t.Name
+$$;
+
+-- 062 frmCheckedlistItem: "EXEC [Load_ArchitecturalDocs]" -> every stage document (a step may send one).
+CREATE OR REPLACE FUNCTION Load_ArchitecturalDocs()
+RETURNS TABLE (ID integer, ProcessID integer, StageID integer, Description varchar, DocumentType varchar, FileName varchar, UniqueFileName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT d.ID, d.ProcessID, d.StageID, d.Description, d.DocumentType, d.FileName, d.UniqueFileName FROM ArchitecturalDocuments d
+  WHERE NOT d.IsDeleted ORDER BY d.Description, d.ID
+$$;
+
+-- frmTemplatesCE, frmCheckedlistItem, frmFieldCodeChooser...: "EXEC LoadFieldCodes <FieldCodeType>" -> the field codes of the kind
+-- (-1: all).
+CREATE OR REPLACE FUNCTION LoadFieldCodes(p_FieldCodeType integer) RETURNS SETOF FieldCodes
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM FieldCodes f WHERE NOT f.IsDeleted AND (coalesce($1, -1) = -1 OR f.FieldCodeType = $1) ORDER BY f.Code
+$$;
+
+-- A template as Template's constructor reads it (FileExists: a file is named; who and when made or changed it are not kept).
+DROP VIEW IF EXISTS TemplateRow CASCADE;
+CREATE VIEW TemplateRow AS
+  SELECT t.*, coalesce(t.FileName, '') <> '' AS FileExists, NULL::integer AS CreatedBy, NULL::timestamp AS DateCreated,
+    NULL::timestamp AS LastModified, NULL::integer AS ModifiedBy
+  FROM Templates t;
+
+-- frmTemplatesCE, 062 frmStage: "EXEC LoadTemplate <TemplateID>" -> the template.
+CREATE OR REPLACE FUNCTION LoadTemplate(p_TemplateID integer) RETURNS SETOF TemplateRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM TemplateRow t WHERE t.TemplateID = $1 $$;
