@@ -506,10 +506,10 @@ BEGIN
   END IF;
 END $$;
 
--- AlertEngine: "EXEC [GetAlertIDByType] <event type>, <enabled>" -> the alert kind of the event (scalar; the first).
-CREATE OR REPLACE FUNCTION GetAlertIDByType(p_AlertTypeID integer, p_Enabled boolean) RETURNS TABLE (ID integer)
+-- AlertEngine: "EXEC [GetAlertIDByType] <event type>, <enabled: 1/0>" -> the alert kind of the event (scalar; the first).
+CREATE OR REPLACE FUNCTION GetAlertIDByType(p_AlertTypeID integer, p_Enabled integer) RETURNS TABLE (ID integer)
 LANGUAGE sql STABLE AS $$
-  SELECT t.ID FROM AlertTypes t WHERE t.AlertTypeID = $1 AND NOT t.IsDeleted AND (NOT $2 OR t.Enabled) ORDER BY t.IsStatic DESC, t.ID LIMIT 1
+  SELECT t.ID FROM AlertTypes t WHERE t.AlertTypeID = $1 AND NOT t.IsDeleted AND (coalesce($2, 0) = 0 OR t.Enabled) ORDER BY t.IsStatic DESC, t.ID LIMIT 1
 $$;
 
 -- AlertEngine: "[CreateSubscriptions] <AlertTypeID>, <AlertID>, <ClientID>, <DisplayOn or NULL>" hands the alert to every
@@ -1052,3 +1052,929 @@ LANGUAGE sql STABLE AS $$
   SELECT count(*)::integer FROM KBCategories c
   WHERE c.KBCatType = $2 AND NOT coalesce(c.IsDeleted, false) AND c.CategoryName ILIKE coalesce($1, '') || '%'
 $$;
+
+-- AlertEngine: "EXEC [GetAlertData] <event type>" -> the configured alert kinds of the event (ID, the kind's key).
+CREATE OR REPLACE FUNCTION GetAlertData(p_AlertEventType integer) RETURNS TABLE (ID integer, AlertTypeID integer, AlertTypeText text, DisplayName text, Enabled boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT t.ID, t.AlertTypeID, t.AlertTypeText, t.DisplayName, t.Enabled FROM AlertTypes t
+  WHERE t.AlertTypeID = $1 AND NOT t.IsStatic AND NOT t.IsDeleted AND t.Enabled ORDER BY t.ID
+$$;
+
+-- AlertEngine: "EXEC [GetParamData] <event type>" -> the settings (AlertTypeID, AlertParameterName, AlertParameterValue)
+-- of the event's alert kinds.
+CREATE OR REPLACE FUNCTION GetParamData(p_AlertEventType integer) RETURNS SETOF AlertParameters
+LANGUAGE sql STABLE AS $$
+  SELECT p.* FROM AlertParameters p JOIN AlertTypes t ON t.ID = p.AlertTypeID
+  WHERE t.AlertTypeID = $1 AND NOT t.IsStatic AND NOT t.IsDeleted AND t.Enabled ORDER BY p.AlertTypeID, p.AlertParameterID
+$$;
+
+-- AlertEngine (balance threshold): "EXEC GetAlertTextData <AccountID>" -> the GL account's association (clientname) and
+-- the account (number - name).
+CREATE OR REPLACE FUNCTION GetAlertTextData(p_AccountID integer) RETURNS TABLE (clientname varchar, account text)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientName::varchar, a.AccountNumber || ' - ' || a.AccountName FROM Accounts a LEFT JOIN Clients c ON c.ClientID = a.ClientID
+  WHERE a.AccountID = $1
+$$;
+
+-- AlertEngine.LoadGatewaySubs: "[GetAlertGatewaySubs] @RefType, @AlertTypeID" -> the deliveries of the event's alerts
+-- through the gateway (e-mail 1, phone 2; a subscription to both, 3, serves each).
+CREATE OR REPLACE FUNCTION GetAlertGatewaySubs(p_RefType integer, p_AlertTypeID integer)
+RETURNS TABLE (SubID integer, AlertTypeID integer, RefType integer, UserType integer, UserID integer, EmailAddress varchar, PhoneNumber varchar, IsDeleted boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT s.SubID, s.AlertTypeID, s.RefType, s.UserType, s.UserID, s.EmailAddress, s.PhoneNumber, s.IsDeleted FROM AlertGatewaySubs s
+  WHERE s.AlertTypeID = $2 AND (s.RefType = $1 OR s.RefType = 3) AND NOT s.IsDeleted ORDER BY s.SubID
+$$;
+
+-- GatewaySub.Save: "[SaveAlertGatewaySub]" (@NewID out) adds (SubID 0) or changes a delivery subscription; IsDeleted flags it.
+CREATE OR REPLACE FUNCTION SaveAlertGatewaySub(p_SubID integer, p_AlertTypeID integer, p_RefType integer, p_UserType integer, p_UserID integer,
+  p_EmailAddress varchar, p_PhoneNumber varchar, p_ActiveUserID integer, p_IsDeleted boolean, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_SubID, 0) > 0 THEN
+    UPDATE AlertGatewaySubs SET AlertTypeID = p_AlertTypeID, RefType = p_RefType, UserType = p_UserType, UserID = p_UserID,
+      EmailAddress = p_EmailAddress, PhoneNumber = p_PhoneNumber, ModifiedBy = p_ActiveUserID, IsDeleted = coalesce(p_IsDeleted, false)
+    WHERE SubID = p_SubID;
+    NewID := p_SubID;
+  ELSE
+    INSERT INTO AlertGatewaySubs (AlertTypeID, RefType, UserType, UserID, EmailAddress, PhoneNumber, ModifiedBy, IsDeleted)
+    VALUES (p_AlertTypeID, p_RefType, p_UserType, p_UserID, p_EmailAddress, p_PhoneNumber, p_ActiveUserID, coalesce(p_IsDeleted, false))
+    RETURNING SubID INTO NewID;
+  END IF;
+END $$;
+
+-- AlertMessage.Save: "[SaveAlertMessage]" (@NewID out) adds (MessageID 0) or changes an outgoing alert message.
+CREATE OR REPLACE FUNCTION SaveAlertMessage(p_MessageID integer, p_RefType integer, p_SendTo varchar, p_SendFrom varchar, p_Header varchar,
+  p_Body varchar, p_Successful boolean, p_UserID integer, p_IsDeleted boolean, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_MessageID, 0) > 0 THEN
+    UPDATE AlertMessages SET RefType = p_RefType, SendTo = p_SendTo, SendFrom = p_SendFrom, Header = p_Header, Body = p_Body,
+      Successful = coalesce(p_Successful, false), ModifiedBy = p_UserID, IsDeleted = coalesce(p_IsDeleted, false)
+    WHERE MessageID = p_MessageID;
+    NewID := p_MessageID;
+  ELSE
+    INSERT INTO AlertMessages (RefType, SendTo, SendFrom, Header, Body, Successful, ModifiedBy, IsDeleted)
+    VALUES (p_RefType, p_SendTo, p_SendFrom, p_Header, p_Body, coalesce(p_Successful, false), p_UserID, coalesce(p_IsDeleted, false))
+    RETURNING MessageID INTO NewID;
+  END IF;
+END $$;
+
+-- frmScheduleItems: "EXEC ResetTask <ItemID>" clears the task's last run, so the scheduler takes it at its next run.
+CREATE OR REPLACE FUNCTION ResetTask(p_ItemID integer) RETURNS void
+LANGUAGE sql AS $$ UPDATE ScheduleItems SET LastRun = NULL WHERE ItemID = $1 $$;
+
+-- AlertEngine: "[CheckForAlertOfTypeX] <AlertTypes.ID>" -> whether the configured alert kind is there and on (count, scalar).
+CREATE OR REPLACE FUNCTION CheckForAlertOfTypeX(p_ID integer) RETURNS TABLE (AlertCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT count(*)::integer FROM AlertTypes t WHERE t.ID = $1 AND t.Enabled AND NOT t.IsDeleted
+$$;
+
+-- AlertEngine.HandleStaticAlerts: "[CheckForStaticAlertOfTypeX] <event type>" -> how many static alert kinds of the event
+-- are on (0: the static step is skipped) (scalar).
+CREATE OR REPLACE FUNCTION CheckForStaticAlertOfTypeX(p_AlertEventType integer) RETURNS TABLE (AlertCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT count(*)::integer FROM AlertTypes t WHERE t.AlertTypeID = $1 AND t.IsStatic AND t.Enabled AND NOT t.IsDeleted
+$$;
+
+-- ===== Architectural processes, stages and steps (033_ArcClasses, fMasterArcProcess) =====
+
+-- ArchitecturalProcess.Save / Delete: "SaveArchitecturalProcess" (@NewID out) adds (ProcessID 0) or changes an
+-- architectural process (a notification process of the given type); IsDeleted flags it.
+CREATE OR REPLACE FUNCTION SaveArchitecturalProcess(p_ProcessID integer, p_ProcessName varchar, p_ProcessType integer, p_TAcctID integer,
+  p_IsDeleted boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_ProcessID, 0) > 0 THEN
+    UPDATE NotificationProcesses SET ProcessName = p_ProcessName, ProcessType = p_ProcessType, TAcctID = p_TAcctID,
+      IsDeleted = coalesce(p_IsDeleted, false) WHERE ProcessID = p_ProcessID;
+    NewID := p_ProcessID;
+  ELSE
+    INSERT INTO NotificationProcesses (ProcessName, ProcessType, TAcctID, IsDeleted)
+    VALUES (p_ProcessName, p_ProcessType, p_TAcctID, coalesce(p_IsDeleted, false)) RETURNING ProcessID INTO NewID;
+  END IF;
+END $$;
+
+-- ArchitecturalProcess.LoadAppliesToTypes: "EXEC [LoadArchitecturalAppliesToTypes] <ProcessID>" -> the request types (TypeID).
+CREATE OR REPLACE FUNCTION LoadArchitecturalAppliesToTypes(p_ProcessID integer) RETURNS TABLE (TypeID integer)
+LANGUAGE sql STABLE AS $$ SELECT l.TypeID FROM ArcProcessTypeLinks l WHERE l.ProcessID = $1 ORDER BY l.TypeID $$;
+
+-- fMasterArcProcess: "[SaveArchitecturalAppliedTypesLinks] @ProcessID, @AppliedTypes" sets the process's request types
+-- to the pipe-terminated list ("3|7|"; "" none).
+CREATE OR REPLACE FUNCTION SaveArchitecturalAppliedTypesLinks(p_ProcessID integer, p_AppliedTypes varchar) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM ArcProcessTypeLinks WHERE ProcessID = $1;
+  INSERT INTO ArcProcessTypeLinks (ProcessID, TypeID)
+  SELECT DISTINCT $1, t::integer FROM unnest(string_to_array(coalesce($2, ''), '|')) t WHERE trim(t) <> '';
+$$;
+
+-- ArchitecturalProcess.LoadStages: "EXEC LoadArchitecturalStages <ProcessID>" -> three tables, handed over as cursors:
+-- the process's stages in order; the request types each applies to (StageID, ClientID, ArcTypeID); the associations'
+-- own durations (ClientID, StageID, Duration).
+CREATE OR REPLACE FUNCTION LoadArchitecturalStages(p_ProcessID integer)
+RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+BEGIN
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadarchitecturalstages_stages') THEN EXECUTE 'CLOSE loadarchitecturalstages_stages'; END IF;
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadarchitecturalstages_types') THEN EXECUTE 'CLOSE loadarchitecturalstages_types'; END IF;
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadarchitecturalstages_ovr') THEN EXECUTE 'CLOSE loadarchitecturalstages_ovr'; END IF;
+  EXECUTE 'DECLARE loadarchitecturalstages_stages CURSOR WITH HOLD FOR
+    SELECT s.ID, s.ProcessID, s.StageName, s.StageCode, s.Duration, s.AutoAdvance, s.AutoApprove, s.AutoReject, s.DisplayOrder,
+      s.ApprovalStage, s.RejectionStage, s.StatusID, s.AppliesToAll
+    FROM ArchitecturalStages s WHERE s.ProcessID = $1 AND NOT s.IsDeleted ORDER BY s.DisplayOrder, s.ID' USING p_ProcessID;
+  EXECUTE 'DECLARE loadarchitecturalstages_types CURSOR WITH HOLD FOR
+    SELECT l.StageID, l.ClientID, l.ArcTypeID FROM ArcStageTypeLinks l JOIN ArchitecturalStages s ON s.ID = l.StageID
+    WHERE s.ProcessID = $1 ORDER BY l.StageID, l.ClientID, l.ArcTypeID' USING p_ProcessID;
+  EXECUTE 'DECLARE loadarchitecturalstages_ovr CURSOR WITH HOLD FOR
+    SELECT o.ClientID, o.StageID, o.Duration FROM ClientArcStageSettings o JOIN ArchitecturalStages s ON s.ID = o.StageID
+    WHERE s.ProcessID = $1 ORDER BY o.ClientID, o.StageID' USING p_ProcessID;
+  RETURN NEXT 'loadarchitecturalstages_stages';
+  RETURN NEXT 'loadarchitecturalstages_types';
+  RETURN NEXT 'loadarchitecturalstages_ovr';
+END $$;
+
+-- ArchitecturalStage.Save / Delete: "[SaveArchitecturalStage]" (@NewID out) adds (ID 0) or changes a stage; IsDeleted flags it.
+CREATE OR REPLACE FUNCTION SaveArchitecturalStage(p_ID integer, p_ProcessID integer, p_StageName varchar, p_StageCode varchar, p_Duration integer,
+  p_AutoAdvance boolean, p_AutoApprove boolean, p_AutoReject boolean, p_ApprovalStage boolean, p_RejectionStage boolean, p_StatusID integer,
+  p_DisplayOrder integer, p_AppliesToAll boolean, p_IsDeleted boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_ID, 0) > 0 THEN
+    UPDATE ArchitecturalStages SET ProcessID = p_ProcessID, StageName = p_StageName, StageCode = p_StageCode, Duration = p_Duration,
+      AutoAdvance = coalesce(p_AutoAdvance, false), AutoApprove = coalesce(p_AutoApprove, false), AutoReject = coalesce(p_AutoReject, false),
+      ApprovalStage = coalesce(p_ApprovalStage, false), RejectionStage = coalesce(p_RejectionStage, false), StatusID = p_StatusID,
+      DisplayOrder = p_DisplayOrder, AppliesToAll = coalesce(p_AppliesToAll, true), IsDeleted = coalesce(p_IsDeleted, false), ModifiedBy = p_UserID
+    WHERE ID = p_ID;
+    NewID := p_ID;
+  ELSE
+    INSERT INTO ArchitecturalStages (ProcessID, StageName, StageCode, Duration, AutoAdvance, AutoApprove, AutoReject, ApprovalStage,
+      RejectionStage, StatusID, DisplayOrder, AppliesToAll, IsDeleted, ModifiedBy)
+    VALUES (p_ProcessID, p_StageName, p_StageCode, p_Duration, coalesce(p_AutoAdvance, false), coalesce(p_AutoApprove, false),
+      coalesce(p_AutoReject, false), coalesce(p_ApprovalStage, false), coalesce(p_RejectionStage, false), p_StatusID, p_DisplayOrder,
+      coalesce(p_AppliesToAll, true), coalesce(p_IsDeleted, false), p_UserID) RETURNING ID INTO NewID;
+  END IF;
+END $$;
+
+-- ArchitecturalStage.Save: "EXEC [ClearArcStageAppliesToTypes] <StageID>,<ClientID>" / "EXEC [SaveArcStageAppliesToTypes]
+-- <StageID>,<ClientID>,<TypeID>" clear and add the request types the stage applies to for the association (0: all).
+CREATE OR REPLACE FUNCTION ClearArcStageAppliesToTypes(p_StageID integer, p_ClientID integer) RETURNS void
+LANGUAGE sql AS $$ DELETE FROM ArcStageTypeLinks WHERE StageID = $1 AND ClientID = coalesce($2, 0) $$;
+CREATE OR REPLACE FUNCTION SaveArcStageAppliesToTypes(p_StageID integer, p_ClientID integer, p_TypeID integer) RETURNS void
+LANGUAGE sql AS $$ INSERT INTO ArcStageTypeLinks (StageID, ClientID, ArcTypeID) VALUES ($1, coalesce($2, 0), $3) $$;
+
+-- ArchitecturalStage.SaveClientSettingsOverride: "[SaveClientArcSettingsOverride] @StageID, @ClientID, @NumberOfDays, @UserID"
+-- keeps the association's own duration of the stage.
+CREATE OR REPLACE FUNCTION SaveClientArcSettingsOverride(p_StageID integer, p_ClientID integer, p_NumberOfDays integer, p_UserID integer) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE ClientArcStageSettings SET Duration = p_NumberOfDays, ModifiedBy = p_UserID WHERE StageID = p_StageID AND ClientID = p_ClientID;
+  IF NOT FOUND THEN
+    INSERT INTO ClientArcStageSettings (StageID, ClientID, Duration, ModifiedBy) VALUES (p_StageID, p_ClientID, p_NumberOfDays, p_UserID);
+  END IF;
+END $$;
+
+-- The steps with the names of their fee type, template and document (LoadArcSteps, LoadArcStep).
+DROP VIEW IF EXISTS ArcStepDetail CASCADE;
+CREATE VIEW ArcStepDetail AS
+  SELECT s.StepID, s.StepType, s.StepText, s.StepLongText, s.NotifyMgmtCo, s.NotifyOwner, s.NotifyBoard, s.RequiresPrior, s.SendLetter,
+    s.TemplateID, s.SendDocument, s.DocumentID, s.ApprovalCount, s.BoardApprovalOption, s.RequiresVerification, s.IsDeleted, s.StageID,
+    s.DisplayOrder, s.FeeAmount, s.FeeType, s.ReqDesc, s.ReqLongDesc, f.FeeTypeName, t.Name AS TemplateName, d.Description AS DocumentName,
+    d.FileName AS DocumentFileName, s.ResponsibleParty, s.CustomStep, s.ArcItemID, s.ClientID, s.AppliesToAll, s.OwnerTemplate, s.BoardTemplate
+  FROM ArcSteps s LEFT JOIN ArchitecturalFeeTypes f ON f.FeeTypeID = s.FeeType LEFT JOIN Templates t ON t.TemplateID = s.TemplateID
+    LEFT JOIN ArchitecturalDocuments d ON d.ID = s.DocumentID;
+
+-- ArchitecturalStage.LoadSteps: "[LoadArcSteps] @StageID, @ClientID, @ArcItemID" -> two tables, handed over as cursors: the
+-- stage's steps as the association (and request) sees them (the shared ones not left out for it, and its own copies),
+-- with the names of their fee type, template and document; and the request types each applies to (StepID, ClientID,
+-- ArcTypeID).
+CREATE OR REPLACE FUNCTION LoadArcSteps(p_StageID integer, p_ClientID integer, p_ArcItemID integer)
+RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+BEGIN
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadarcsteps_steps') THEN EXECUTE 'CLOSE loadarcsteps_steps'; END IF;
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadarcsteps_types') THEN EXECUTE 'CLOSE loadarcsteps_types'; END IF;
+  EXECUTE 'DECLARE loadarcsteps_steps CURSOR WITH HOLD FOR
+    SELECT s.* FROM ArcStepDetail s
+    WHERE s.StageID = $1 AND NOT s.IsDeleted
+      AND (s.ClientID = 0 OR s.ClientID = $2) AND (s.ArcItemID = 0 OR s.ArcItemID = $3)
+      AND NOT EXISTS (SELECT 1 FROM ArcStepOverrides o WHERE o.StepID = s.StepID AND NOT o.IsDeleted AND o.ClientID = $2 AND $2 <> 0
+        AND (o.ArcItemID = 0 OR o.ArcItemID = $3))
+    ORDER BY s.DisplayOrder, s.StepID' USING p_StageID, coalesce(p_ClientID, 0), coalesce(p_ArcItemID, 0);
+  EXECUTE 'DECLARE loadarcsteps_types CURSOR WITH HOLD FOR
+    SELECT l.StepID, l.ClientID, l.ArcTypeID FROM ArcStepTypeLinks l JOIN ArcSteps s ON s.StepID = l.StepID
+    WHERE s.StageID = $1 ORDER BY l.StepID, l.ClientID, l.ArcTypeID' USING p_StageID;
+  RETURN NEXT 'loadarcsteps_steps';
+  RETURN NEXT 'loadarcsteps_types';
+END $$;
+
+-- ArcStep.Save: "[SaveArcStep]" (@NewID out) adds (StepID 0) or changes a step; IsDeleted flags it.
+CREATE OR REPLACE FUNCTION SaveArcStep(p_ClientID integer, p_StepID integer, p_StageID integer, p_StepType integer, p_StepText text,
+  p_StepLongText text, p_NotifyOwner boolean, p_NotifyBoard boolean, p_NotifyMgmtCo boolean, p_RequiresPrior boolean, p_SendLetter boolean,
+  p_TemplateID integer, p_SendDocument boolean, p_DocumentID integer, p_ApprovalCount integer, p_BoardApprovalOption integer,
+  p_RequiresVerification boolean, p_DisplayOrder numeric, p_AppliesToAll boolean, p_ResponsibleParty integer, p_FeeAmount numeric,
+  p_FeeType integer, p_ReqDesc text, p_ReqLongDesc text, p_CustomStep boolean, p_OverrideClientID integer, p_ArcItemID integer,
+  p_IsDeleted boolean, p_UserID integer, p_OwnerTemplate text, p_BoardTemplate text, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_StepID, 0) > 0 THEN
+    UPDATE ArcSteps SET ClientID = coalesce(p_ClientID, 0), StageID = p_StageID, StepType = p_StepType, StepText = p_StepText,
+      StepLongText = p_StepLongText, NotifyOwner = coalesce(p_NotifyOwner, false), NotifyBoard = coalesce(p_NotifyBoard, false),
+      NotifyMgmtCo = coalesce(p_NotifyMgmtCo, false), RequiresPrior = coalesce(p_RequiresPrior, false), SendLetter = coalesce(p_SendLetter, false),
+      TemplateID = p_TemplateID, SendDocument = coalesce(p_SendDocument, false), DocumentID = p_DocumentID, ApprovalCount = p_ApprovalCount,
+      BoardApprovalOption = p_BoardApprovalOption, RequiresVerification = coalesce(p_RequiresVerification, false), DisplayOrder = p_DisplayOrder,
+      AppliesToAll = coalesce(p_AppliesToAll, true), ResponsibleParty = p_ResponsibleParty, FeeAmount = p_FeeAmount, FeeType = p_FeeType,
+      ReqDesc = p_ReqDesc, ReqLongDesc = p_ReqLongDesc, CustomStep = coalesce(p_CustomStep, false), OverrideClientID = coalesce(p_OverrideClientID, 0),
+      ArcItemID = coalesce(p_ArcItemID, 0), IsDeleted = coalesce(p_IsDeleted, false), ModifiedBy = p_UserID, OwnerTemplate = p_OwnerTemplate,
+      BoardTemplate = p_BoardTemplate
+    WHERE StepID = p_StepID;
+    NewID := p_StepID;
+  ELSE
+    INSERT INTO ArcSteps (ClientID, StageID, StepType, StepText, StepLongText, NotifyOwner, NotifyBoard, NotifyMgmtCo, RequiresPrior, SendLetter,
+      TemplateID, SendDocument, DocumentID, ApprovalCount, BoardApprovalOption, RequiresVerification, DisplayOrder, AppliesToAll, ResponsibleParty,
+      FeeAmount, FeeType, ReqDesc, ReqLongDesc, CustomStep, OverrideClientID, ArcItemID, IsDeleted, ModifiedBy, OwnerTemplate, BoardTemplate)
+    VALUES (coalesce(p_ClientID, 0), p_StageID, p_StepType, p_StepText, p_StepLongText, coalesce(p_NotifyOwner, false), coalesce(p_NotifyBoard, false),
+      coalesce(p_NotifyMgmtCo, false), coalesce(p_RequiresPrior, false), coalesce(p_SendLetter, false), p_TemplateID, coalesce(p_SendDocument, false),
+      p_DocumentID, p_ApprovalCount, p_BoardApprovalOption, coalesce(p_RequiresVerification, false), p_DisplayOrder, coalesce(p_AppliesToAll, true),
+      p_ResponsibleParty, p_FeeAmount, p_FeeType, p_ReqDesc, p_ReqLongDesc, coalesce(p_CustomStep, false), coalesce(p_OverrideClientID, 0),
+      coalesce(p_ArcItemID, 0), coalesce(p_IsDeleted, false), p_UserID, p_OwnerTemplate, p_BoardTemplate) RETURNING StepID INTO NewID;
+  END IF;
+END $$;
+
+-- ArcStep.Save: "EXEC [ClearArcAppliesToTypes] <StepID>,<ClientID>" / "EXEC [SaveArcAppliesToTypes] <StepID>,<ClientID>,<TypeID>"
+-- clear and add the request types the step applies to for the association (0: all).
+CREATE OR REPLACE FUNCTION ClearArcAppliesToTypes(p_StepID integer, p_ClientID integer) RETURNS void
+LANGUAGE sql AS $$ DELETE FROM ArcStepTypeLinks WHERE StepID = $1 AND ClientID = coalesce($2, 0) $$;
+CREATE OR REPLACE FUNCTION SaveArcAppliesToTypes(p_StepID integer, p_ClientID integer, p_TypeID integer) RETURNS void
+LANGUAGE sql AS $$ INSERT INTO ArcStepTypeLinks (StepID, ClientID, ArcTypeID) VALUES ($1, coalesce($2, 0), $3) $$;
+
+-- ArcStep.SaveOverride: "[SaveArcStepOverride] @ID, @StepID, @ClientID, @ArcItemID, @IsDeleted, @UserID" leaves the shared
+-- step out for the association (and request: ArcItemID); IsDeleted drops that again.
+CREATE OR REPLACE FUNCTION SaveArcStepOverride(p_ID integer, p_StepID integer, p_ClientID integer, p_ArcItemID integer, p_IsDeleted boolean,
+  p_UserID integer) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE ArcStepOverrides SET IsDeleted = false, ModifiedBy = p_UserID
+  WHERE StepID = p_StepID AND ClientID = p_ClientID AND ArcItemID = coalesce(p_ArcItemID, 0);
+  IF NOT FOUND THEN
+    INSERT INTO ArcStepOverrides (StepID, ClientID, ArcItemID, ModifiedBy) VALUES (p_StepID, p_ClientID, coalesce(p_ArcItemID, 0), p_UserID);
+  END IF;
+END $$;
+
+-- ArcStatusType.Save: "[SaveArcStatusType]" (@NewID out) adds (StatusID 0) or changes a stage status; IsDeleted flags it.
+CREATE OR REPLACE FUNCTION SaveArcStatusType(p_StatusID integer, p_StatusType integer, p_StatusText text, p_IsDeleted boolean, p_UserID integer,
+  OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_StatusID, 0) > 0 THEN
+    UPDATE ArcStatusTypes SET StatusType = p_StatusType, StatusText = p_StatusText, IsDeleted = coalesce(p_IsDeleted, false), ModifiedBy = p_UserID
+    WHERE StatusID = p_StatusID;
+    NewID := p_StatusID;
+  ELSE
+    INSERT INTO ArcStatusTypes (StatusType, StatusText, IsDeleted, ModifiedBy) VALUES (p_StatusType, p_StatusText, coalesce(p_IsDeleted, false), p_UserID)
+    RETURNING StatusID INTO NewID;
+  END IF;
+END $$;
+
+-- frmArcTypes: "EXEC [LoadArchitecturalStatusTypes]" -> the stage statuses (StatusID, StatusType, StatusText).
+CREATE OR REPLACE FUNCTION LoadArchitecturalStatusTypes() RETURNS TABLE (StatusID integer, StatusType integer, StatusText text)
+LANGUAGE sql STABLE AS $$ SELECT s.StatusID, s.StatusType, s.StatusText FROM ArcStatusTypes s WHERE NOT s.IsDeleted ORDER BY s.StatusText $$;
+
+-- ArchitecturalType.Save: "[SaveArchitecturalType]" (@NewID out) adds (ID 0) or changes a request type; IsDeleted flags it.
+CREATE OR REPLACE FUNCTION SaveArchitecturalType(p_ID integer, p_ArchitecturalType varchar, p_IsDeleted boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_ID, 0) > 0 THEN
+    UPDATE ArchitecturalTypes SET ArchitecturalType = p_ArchitecturalType, IsDeleted = coalesce(p_IsDeleted, false) WHERE ID = p_ID;
+    NewID := p_ID;
+  ELSE
+    INSERT INTO ArchitecturalTypes (ArchitecturalType, IsDeleted) VALUES (p_ArchitecturalType, coalesce(p_IsDeleted, false)) RETURNING ID INTO NewID;
+  END IF;
+END $$;
+
+-- ArchitecturalFeeType.Save: "[SaveArchitecturalFeeType]" (@NewID out) adds (FeeTypeID 0) or changes a fee type; IsDeleted flags it.
+CREATE OR REPLACE FUNCTION SaveArchitecturalFeeType(p_FeeTypeID integer, p_FeeTypeName varchar, p_IsDeleted boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_FeeTypeID, 0) > 0 THEN
+    UPDATE ArchitecturalFeeTypes SET FeeTypeName = p_FeeTypeName, IsDeleted = coalesce(p_IsDeleted, false) WHERE FeeTypeID = p_FeeTypeID;
+    NewID := p_FeeTypeID;
+  ELSE
+    INSERT INTO ArchitecturalFeeTypes (FeeTypeName, IsDeleted) VALUES (p_FeeTypeName, coalesce(p_IsDeleted, false)) RETURNING FeeTypeID INTO NewID;
+  END IF;
+END $$;
+
+-- ===== Architectural requests (ArchitecturalItem, frmArchitectural, frmDXArchitecturalViewer) =====
+
+-- ArchitecturalItem.Save: "[SaveUnitArchitectural]" (@NewID out) adds (ArchitecturalID 0) or changes a request; IsDeleted
+-- (1/0) flags it.
+CREATE OR REPLACE FUNCTION SaveUnitArchitectural(p_ArchitecturalID integer, p_ProcessID integer, p_ClientID integer, p_GroupID integer,
+  p_UnitID integer, p_TAcctID integer, p_ProcessStartDate timestamp, p_Status integer, p_RequestTypeID integer, p_PrimaryStatus integer,
+  p_VendorID integer, p_IsDeleted integer, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_ArchitecturalID, 0) > 0 THEN
+    UPDATE ArchitecturalItems SET ProcessID = p_ProcessID, ClientID = p_ClientID, GroupID = p_GroupID, UnitID = p_UnitID, TAcctID = p_TAcctID,
+      ProcessStartDate = p_ProcessStartDate, Status = p_Status, RequestTypeID = p_RequestTypeID, PrimaryStatus = coalesce(p_PrimaryStatus, -1),
+      VendorID = p_VendorID, IsDeleted = coalesce(p_IsDeleted, 0) <> 0, ModifiedBy = p_UserID
+    WHERE ArchitecturalID = p_ArchitecturalID;
+    NewID := p_ArchitecturalID;
+  ELSE
+    INSERT INTO ArchitecturalItems (ProcessID, ClientID, GroupID, UnitID, TAcctID, ProcessStartDate, Status, RequestTypeID, PrimaryStatus,
+      VendorID, IsDeleted, CreatedByType, CreatedBy, ModifiedBy)
+    VALUES (p_ProcessID, p_ClientID, p_GroupID, p_UnitID, p_TAcctID, coalesce(p_ProcessStartDate, now()::timestamp), p_Status, p_RequestTypeID,
+      coalesce(p_PrimaryStatus, -1), p_VendorID, coalesce(p_IsDeleted, 0) <> 0, 1, p_UserID, p_UserID) RETURNING ArchitecturalID INTO NewID;
+  END IF;
+END $$;
+
+-- The requests with what the viewer and the request form read: the process, request type, home, current account,
+-- current stage (that of the latest step taken, else the process's first), its status and the date of the next action
+-- (the latest step's date, else the start, plus the stage's duration).
+DROP VIEW IF EXISTS ArchitecturalItemDetail CASCADE;
+CREATE VIEW ArchitecturalItemDetail AS
+  SELECT x.*, st.StageName, st.StageCode, ss.StatusText AS CurrentStatus, ss.StatusText,
+    (coalesce(x.LastActionDate, x.ProcessStartDate) + make_interval(days => coalesce(st.Duration, 0)))::timestamp AS NextActionDate
+  FROM (
+    SELECT a.ArchitecturalID, a.ProcessID, p.ProcessName::varchar AS ProcessName, a.RequestTypeID, t.ArchitecturalType::varchar AS RequestType,
+      a.ClientID, c.ClientName::varchar AS ClientName, a.GroupID, g.GroupName::varchar AS GroupName, a.UnitID, ua.UnitAccountID,
+      ua.AccountNumber::varchar AS AccountNumber, a.TAcctID, a.ProcessStartDate, a.Status, a.PrimaryStatus, a.VendorID,
+      coalesce(v.CompanyName, v.VendorName)::varchar AS Vendor, u.LotNumber, u.UnitNumber::varchar AS UnitNumber, u.Address1::varchar AS Address,
+      lpad(a.ArchitecturalID::text, 6, '0') AS ApplicationNumber, a.CreatedByType, a.IsDeleted,
+      coalesce((SELECT sa.StageID FROM ArcStepActions sa WHERE sa.ArcItemID = a.ArchitecturalID AND NOT sa.IsDeleted AND coalesce(sa.StageID, 0) > 0
+                ORDER BY sa.ActionDate DESC, sa.ID DESC LIMIT 1),
+               (SELECT s.ID FROM ArchitecturalStages s WHERE s.ProcessID = a.ProcessID AND NOT s.IsDeleted ORDER BY s.DisplayOrder, s.ID LIMIT 1)) AS StageID,
+      (SELECT max(sa.ActionDate) FROM ArcStepActions sa WHERE sa.ArcItemID = a.ArchitecturalID AND NOT sa.IsDeleted) AS LastActionDate
+    FROM ArchitecturalItems a
+      LEFT JOIN NotificationProcesses p ON p.ProcessID = a.ProcessID LEFT JOIN ArchitecturalTypes t ON t.ID = a.RequestTypeID
+      LEFT JOIN Clients c ON c.ClientID = a.ClientID LEFT JOIN Groups g ON g.GroupID = a.GroupID LEFT JOIN Units u ON u.UnitID = a.UnitID
+      LEFT JOIN Vendors v ON v.VendorID = a.VendorID
+      LEFT JOIN LATERAL (SELECT x.UnitAccountID, x.AccountNumber FROM UnitAccounts x WHERE x.UnitID = a.UnitID AND NOT x.IsDeleted
+                         ORDER BY x.IsCurrent DESC, x.UnitAccountID DESC LIMIT 1) ua ON true
+  ) x LEFT JOIN ArchitecturalStages st ON st.ID = x.StageID LEFT JOIN ArcStatusTypes ss ON ss.StatusID = st.StatusID;
+
+-- frmArchitectural / ArchitecturalProcessing: "[LoadArchitecturalItem] @ArchitecturalID" -> the request.
+CREATE OR REPLACE FUNCTION LoadArchitecturalItem(p_ArchitecturalID integer) RETURNS SETOF ArchitecturalItemDetail
+LANGUAGE sql STABLE AS $$ SELECT * FROM ArchitecturalItemDetail d WHERE d.ArchitecturalID = $1 $$;
+
+-- frmDXArchitecturalViewer: "EXEC LoadArchitecturalItems <UnitID>, <UnitAccountID>, <GroupID>, <ClientID>, <DivisionID>, <UserID>
+-- [, <days>]" -> the requests of the home / account / group / association / division (0: any; the user's dashboard has
+-- chosen them, so UserID restricts nothing), started in
+-- the last <days> when given, with the home's owner, the latest note, whether a letter is ready (ReadyToPrint) and the
+-- attention flag (1 when the next action is due).
+CREATE OR REPLACE FUNCTION LoadArchitecturalItems(p_UnitID integer, p_UnitAccountID integer, p_GroupID integer, p_ClientID integer,
+  p_DivisionID integer, p_UserID integer, p_Days integer DEFAULT NULL)
+RETURNS TABLE (ReadyToPrint boolean, AttentionRequired integer, ArchitecturalID integer, ProcessID integer, ProcessName varchar, RequestTypeID integer,
+  RequestType varchar, StatusText text, ProcessStartDate timestamp, AccountNumber varchar, LotNumber integer, Homeowner text, StageID integer,
+  StageCode varchar, StageName varchar, Address varchar, GroupName varchar, ClientName varchar, NextActionDate timestamp, UnitNumber varchar,
+  ApplicationNumber text, MostRecentNote text, AllNotes text, CanPrint boolean, StepTemplateIDs text, Vendor varchar, PrimaryStatus integer,
+  CreatedByType integer, ClientID integer, GroupID integer, UnitID integer, UnitAccountID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT false, CASE WHEN d.PrimaryStatus = -1 AND d.NextActionDate <= now()::timestamp THEN 1 ELSE 0 END, d.ArchitecturalID, d.ProcessID,
+    d.ProcessName, d.RequestTypeID, d.RequestType, d.StatusText, d.ProcessStartDate, d.AccountNumber, d.LotNumber,
+    (SELECT ct.DisplayName::text FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID
+     WHERE l.UnitAccountID = d.UnitAccountID AND l.IsPrimary LIMIT 1),
+    d.StageID, d.StageCode, d.StageName, d.Address, d.GroupName, d.ClientName, d.NextActionDate, d.UnitNumber, d.ApplicationNumber,
+    (SELECT n.Note::text FROM Notes n WHERE n.RefType = 417 AND n.RefID = d.ArchitecturalID AND NOT n.IsDeleted ORDER BY n.NoteDate DESC, n.NoteID DESC LIMIT 1),
+    (SELECT string_agg(n.Note::text, E'\n' ORDER BY n.NoteDate, n.NoteID) FROM Notes n WHERE n.RefType = 417 AND n.RefID = d.ArchitecturalID AND NOT n.IsDeleted),
+    EXISTS (SELECT 1 FROM ArcSteps s WHERE s.StageID = d.StageID AND s.SendLetter AND NOT s.IsDeleted),
+    (SELECT string_agg(s.TemplateID::text, ',' ORDER BY s.DisplayOrder) FROM ArcSteps s WHERE s.StageID = d.StageID AND s.SendLetter AND NOT s.IsDeleted),
+    d.Vendor, d.PrimaryStatus, d.CreatedByType, d.ClientID, d.GroupID, d.UnitID, d.UnitAccountID
+  FROM ArchitecturalItemDetail d
+  WHERE NOT d.IsDeleted
+    AND (coalesce($1, 0) = 0 OR d.UnitID = $1) AND (coalesce($2, 0) = 0 OR d.UnitAccountID = $2)
+    AND (coalesce($3, 0) = 0 OR d.GroupID = $3) AND (coalesce($4, 0) = 0 OR d.ClientID = $4)
+    AND (coalesce($5, 0) = 0 OR d.ClientID IN (SELECT c.ClientID FROM Clients c WHERE c.DivisionID = $5))
+    AND ($7 IS NULL OR d.ProcessStartDate >= now()::timestamp - make_interval(days => $7))
+  ORDER BY d.ProcessStartDate DESC
+$$;
+
+-- ArcStepAction.Save: "[SaveArcStepAction]" adds (ID 0) or changes a step taken on a request; IsDeleted flags it.
+CREATE OR REPLACE FUNCTION SaveArcStepAction(p_ID integer, p_ArcItemID integer, p_StageID integer, p_StepID integer, p_StepType integer,
+  p_StepText text, p_TemplateID integer, p_RefID integer, p_ActionDate timestamp, p_BatchID integer, p_IsDeleted boolean, p_UserID integer) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_ID, 0) > 0 THEN
+    UPDATE ArcStepActions SET ArcItemID = p_ArcItemID, StageID = p_StageID, StepID = p_StepID, StepType = p_StepType, StepText = p_StepText,
+      TemplateID = p_TemplateID, RefID = p_RefID, ActionDate = p_ActionDate, BatchID = p_BatchID, IsDeleted = coalesce(p_IsDeleted, false),
+      ModifiedBy = p_UserID WHERE ID = p_ID;
+  ELSE
+    INSERT INTO ArcStepActions (ArcItemID, StageID, StepID, StepType, StepText, TemplateID, RefID, ActionDate, BatchID, IsDeleted, ModifiedBy)
+    VALUES (p_ArcItemID, p_StageID, p_StepID, p_StepType, p_StepText, p_TemplateID, p_RefID, p_ActionDate, p_BatchID, coalesce(p_IsDeleted, false), p_UserID);
+  END IF;
+END $$;
+
+-- ArchitecturalItem.LoadStepActions / the viewer's details: "[LoadArchitecturalStepActions] @ArchitecturalID" -> the steps
+-- taken on the request, in order.
+CREATE OR REPLACE FUNCTION LoadArchitecturalStepActions(p_ArchitecturalID integer)
+RETURNS TABLE (ID integer, ArcItemID integer, StageID integer, StepID integer, StepType integer, RefID integer, ActionDate timestamp, StepText text,
+  TemplateID integer, BatchID integer, StageName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.ID, a.ArcItemID, a.StageID, a.StepID, a.StepType, a.RefID, a.ActionDate, a.StepText, a.TemplateID, a.BatchID, s.StageName
+  FROM ArcStepActions a LEFT JOIN ArchitecturalStages s ON s.ID = a.StageID
+  WHERE a.ArcItemID = $1 AND NOT a.IsDeleted ORDER BY a.ActionDate, a.ID
+$$;
+
+-- The architectural bulk print and processing: "[GetNextArcBatch]" -> a new batch number for the step actions of one run (scalar).
+CREATE OR REPLACE FUNCTION GetNextArcBatch() RETURNS TABLE (BatchID integer)
+LANGUAGE sql AS $$ SELECT nextval('ArcBatchNumbers')::integer $$;
+
+
+-- frmArchitectural: "[Arc_RemoveStepAction] @ActionID, @RemoveItems, @UserID" takes a step taken on a request back; with
+-- RemoveItems also what it made (as frmArchitectural clears a stage's actions): the board member's approval or rejection,
+-- the letter's or attached document, the printed letter.
+CREATE OR REPLACE FUNCTION Arc_RemoveStepAction(p_ActionID integer, p_RemoveItems boolean, p_UserID integer) RETURNS TABLE (ID integer)
+LANGUAGE plpgsql AS $$
+DECLARE a ArcStepActions;
+BEGIN
+  UPDATE ArcStepActions x SET IsDeleted = true, ModifiedBy = p_UserID WHERE x.ID = p_ActionID RETURNING * INTO a;
+  IF coalesce(p_RemoveItems, false) AND coalesce(a.RefID, 0) <> 0 THEN
+    IF a.StepType IN (19, 56) THEN UPDATE Arc_BoardApprovals SET IsDeleted = true, ModifiedBy = p_UserID WHERE ApprovalID = a.RefID;
+    ELSIF a.StepType = 21 THEN UPDATE Arc_BoardRejections SET IsDeleted = true, ModifiedBy = p_UserID WHERE RejectionID = a.RefID;
+    ELSIF a.StepType IN (37, 38, 55) THEN UPDATE Documents SET IsDeleted = true WHERE DocumentID = a.RefID;
+    ELSIF a.StepType IN (32, 51) THEN UPDATE PrintedDocuments SET IsDeleted = true WHERE PDocID = a.RefID;
+    END IF;
+  END IF;
+  RETURN QUERY SELECT a.ID WHERE a.ID IS NOT NULL;
+END $$;
+
+-- frmArchitectural (clearing a stage's actions): "[ARC_ClearBoardApproval] @RefID, @UserID" drops the board member's
+-- approval; "[ARC_ClearDocument] @RefID, @UserID" the letter or document made; "[ARC_ClearPrintedLetter] @RefID, @UserID"
+-- the printed letter.
+CREATE OR REPLACE FUNCTION ARC_ClearBoardApproval(p_RefID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$ UPDATE Arc_BoardApprovals SET IsDeleted = true, ModifiedBy = $2 WHERE ApprovalID = $1 $$;
+CREATE OR REPLACE FUNCTION ARC_ClearDocument(p_RefID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$ UPDATE Documents SET IsDeleted = true WHERE DocumentID = $1 $$;
+CREATE OR REPLACE FUNCTION ARC_ClearPrintedLetter(p_RefID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$ UPDATE PrintedDocuments SET IsDeleted = true WHERE PDocID = $1 $$;
+
+-- ArcBoardApproval.Save: "[SaveArcBoardApproval]" / "[SaveArcBoardRejection]" (@NewID out) add (ID 0) or change a board
+-- member's approval or rejection of a request's step; IsDeleted flags it.
+CREATE OR REPLACE FUNCTION SaveArcBoardApproval(p_ApprovalID integer, p_ArcItemID integer, p_StageID integer, p_StepID integer, p_CContactID integer,
+  p_ApprovalDate timestamp, p_IsDeleted boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_ApprovalID, 0) > 0 THEN
+    UPDATE Arc_BoardApprovals SET ArcItemID = p_ArcItemID, StageID = p_StageID, StepID = p_StepID, CContactID = p_CContactID,
+      ApprovalDate = p_ApprovalDate, IsDeleted = coalesce(p_IsDeleted, false), ModifiedBy = p_UserID WHERE ApprovalID = p_ApprovalID;
+    NewID := p_ApprovalID;
+  ELSE
+    INSERT INTO Arc_BoardApprovals (ArcItemID, StageID, StepID, CContactID, ApprovalDate, IsDeleted, ModifiedBy)
+    VALUES (p_ArcItemID, p_StageID, p_StepID, p_CContactID, p_ApprovalDate, coalesce(p_IsDeleted, false), p_UserID) RETURNING ApprovalID INTO NewID;
+  END IF;
+END $$;
+CREATE OR REPLACE FUNCTION SaveArcBoardRejection(p_RejectionID integer, p_ArcItemID integer, p_StageID integer, p_StepID integer, p_CContactID integer,
+  p_RejectionDate timestamp, p_RejectionReason text, p_IsDeleted boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_RejectionID, 0) > 0 THEN
+    UPDATE Arc_BoardRejections SET ArcItemID = p_ArcItemID, StageID = p_StageID, StepID = p_StepID, CContactID = p_CContactID,
+      RejectionDate = p_RejectionDate, RejectionReason = p_RejectionReason, IsDeleted = coalesce(p_IsDeleted, false), ModifiedBy = p_UserID
+    WHERE RejectionID = p_RejectionID;
+    NewID := p_RejectionID;
+  ELSE
+    INSERT INTO Arc_BoardRejections (ArcItemID, StageID, StepID, CContactID, RejectionDate, RejectionReason, IsDeleted, ModifiedBy)
+    VALUES (p_ArcItemID, p_StageID, p_StepID, p_CContactID, p_RejectionDate, p_RejectionReason, coalesce(p_IsDeleted, false), p_UserID)
+    RETURNING RejectionID INTO NewID;
+  END IF;
+END $$;
+
+-- ===== An architectural stage's fees, documents, required items and templates (ArchitecturalStage, CaliberStandards) =====
+
+-- ArchitecturalStage.LoadFees: "EXEC [LoadArchitecturalStageFees] <StageID>" -> the stage's fees.
+CREATE OR REPLACE FUNCTION LoadArchitecturalStageFees(p_StageID integer)
+RETURNS TABLE (FeeID integer, StageID integer, ProcessID integer, Amount numeric, Description varchar, FeeTypeID integer, FeeTypeName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT f.FeeID, f.StageID, f.ProcessID, f.Amount, f.Description, f.FeeTypeID, t.FeeTypeName::varchar
+  FROM ArchitecturalStageFees f LEFT JOIN ArchitecturalFeeTypes t ON t.FeeTypeID = f.FeeTypeID
+  WHERE f.StageID = $1 AND NOT f.IsDeleted ORDER BY f.FeeID
+$$;
+
+-- ArchitecturalFee.Save: "[SaveArchitecturalStageFee]" (@NewID out) adds (FeeID 0) or changes a stage's fee.
+CREATE OR REPLACE FUNCTION SaveArchitecturalStageFee(p_FeeID integer, p_StageID integer, p_ProcessID integer, p_Amount numeric, p_Description varchar,
+  p_FeeTypeID integer, p_IsDeleted boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_FeeID, 0) > 0 THEN
+    UPDATE ArchitecturalStageFees SET StageID = p_StageID, ProcessID = p_ProcessID, Amount = p_Amount, Description = p_Description,
+      FeeTypeID = p_FeeTypeID, IsDeleted = coalesce(p_IsDeleted, false), ModifiedBy = p_UserID WHERE FeeID = p_FeeID;
+    NewID := p_FeeID;
+  ELSE
+    INSERT INTO ArchitecturalStageFees (StageID, ProcessID, Amount, Description, FeeTypeID, IsDeleted, ModifiedBy)
+    VALUES (p_StageID, p_ProcessID, p_Amount, p_Description, p_FeeTypeID, coalesce(p_IsDeleted, false), p_UserID) RETURNING FeeID INTO NewID;
+  END IF;
+END $$;
+
+-- ArchitecturalFee.Save (an association's own fee): "[SaveArchitecturalStageFeePlaceHolder] @IsDeleted" (@FeeID out) makes
+-- the (deleted) master fee its override points at.
+CREATE OR REPLACE FUNCTION SaveArchitecturalStageFeePlaceHolder(p_IsDeleted boolean, OUT FeeID integer)
+LANGUAGE sql AS $$ INSERT INTO ArchitecturalStageFees (IsDeleted) VALUES (coalesce($1, true)) RETURNING FeeID $$;
+
+-- ArchitecturalFee.Save: "[SaveClientArchitecturalStageFee]" (@NewID out) adds (OverrideID 0) or changes an association's
+-- version of a stage's fee.
+CREATE OR REPLACE FUNCTION SaveClientArchitecturalStageFee(p_OverrideID integer, p_ClientID integer, p_FeeID integer, p_StageID integer,
+  p_ProcessID integer, p_Amount numeric, p_Description varchar, p_FeeTypeID integer, p_IsDeleted boolean, p_Excluded boolean, p_UserID integer,
+  OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_OverrideID, 0) > 0 THEN
+    UPDATE ClientArchitecturalStageFees SET ClientID = p_ClientID, FeeID = p_FeeID, StageID = p_StageID, ProcessID = p_ProcessID, Amount = p_Amount,
+      Description = p_Description, FeeTypeID = p_FeeTypeID, IsDeleted = coalesce(p_IsDeleted, false), Excluded = coalesce(p_Excluded, false),
+      ModifiedBy = p_UserID WHERE OverrideID = p_OverrideID;
+    NewID := p_OverrideID;
+  ELSE
+    INSERT INTO ClientArchitecturalStageFees (ClientID, FeeID, StageID, ProcessID, Amount, Description, FeeTypeID, IsDeleted, Excluded, ModifiedBy)
+    VALUES (p_ClientID, p_FeeID, p_StageID, p_ProcessID, p_Amount, p_Description, p_FeeTypeID, coalesce(p_IsDeleted, false),
+      coalesce(p_Excluded, false), p_UserID) RETURNING OverrideID INTO NewID;
+  END IF;
+END $$;
+
+-- CaliberStandards.LoadFees: "EXEC [LoadClientArchitecturalStageFees] <StageID>,<ClientID>" -> the stage's fees as the
+-- association has them: each master fee with its override (OverrideID 0: none), and the association's own fees.
+CREATE OR REPLACE FUNCTION LoadClientArchitecturalStageFees(p_StageID integer, p_ClientID integer)
+RETURNS TABLE (OverrideID integer, Excluded boolean, FeeID integer, StageID integer, ProcessID integer, Amount numeric, Description varchar,
+  FeeTypeID integer, FeeTypeName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(o.OverrideID, 0), coalesce(o.Excluded, false), f.FeeID, coalesce(o.StageID, f.StageID), coalesce(o.ProcessID, f.ProcessID),
+    coalesce(o.Amount, f.Amount), coalesce(o.Description, f.Description), coalesce(o.FeeTypeID, f.FeeTypeID), t.FeeTypeName::varchar
+  FROM ArchitecturalStageFees f
+    LEFT JOIN ClientArchitecturalStageFees o ON o.FeeID = f.FeeID AND o.ClientID = $2 AND NOT o.IsDeleted
+    LEFT JOIN ArchitecturalFeeTypes t ON t.FeeTypeID = coalesce(o.FeeTypeID, f.FeeTypeID)
+  WHERE (f.StageID = $1 OR o.StageID = $1) AND (NOT f.IsDeleted OR o.OverrideID IS NOT NULL)
+  ORDER BY f.FeeID
+$$;
+
+-- ArchitecturalStage.LoadArcDocs: "EXEC [LoadArchitecturalStageDocuments] <StageID>" -> the stage's documents.
+CREATE OR REPLACE FUNCTION LoadArchitecturalStageDocuments(p_StageID integer)
+RETURNS TABLE (ID integer, ProcessID integer, StageID integer, Description varchar, DocumentType varchar, FileName varchar, UniqueFileName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT d.ID, d.ProcessID, d.StageID, d.Description, d.DocumentType, d.FileName, d.UniqueFileName FROM ArchitecturalDocuments d
+  WHERE d.StageID = $1 AND NOT d.IsDeleted ORDER BY d.ID
+$$;
+
+-- ArchitecturalDocument.Save: "[SaveArchitecturalDocument]" (@NewID out) adds (ID 0) or changes a stage's document.
+CREATE OR REPLACE FUNCTION SaveArchitecturalDocument(p_ID integer, p_ProcessID integer, p_StageID integer, p_Description varchar, p_DocumentType varchar,
+  p_FileName varchar, p_UniqueFileName varchar, p_IsDeleted boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_ID, 0) > 0 THEN
+    UPDATE ArchitecturalDocuments SET ProcessID = p_ProcessID, StageID = p_StageID, Description = p_Description, DocumentType = p_DocumentType,
+      FileName = p_FileName, UniqueFileName = p_UniqueFileName, IsDeleted = coalesce(p_IsDeleted, false), ModifiedBy = p_UserID WHERE ID = p_ID;
+    NewID := p_ID;
+  ELSE
+    INSERT INTO ArchitecturalDocuments (ProcessID, StageID, Description, DocumentType, FileName, UniqueFileName, IsDeleted, ModifiedBy)
+    VALUES (p_ProcessID, p_StageID, p_Description, p_DocumentType, p_FileName, p_UniqueFileName, coalesce(p_IsDeleted, false), p_UserID)
+    RETURNING ID INTO NewID;
+  END IF;
+END $$;
+
+-- ArchitecturalDocument.Save: "[SaveClientArchitecturalDocument]" (@NewID out) adds (OverrideID 0) or changes an association's
+-- version of a stage's document.
+CREATE OR REPLACE FUNCTION SaveClientArchitecturalDocument(p_OverrideID integer, p_ClientID integer, p_DocID integer, p_StageID integer,
+  p_ProcessID integer, p_Description varchar, p_DocumentType varchar, p_FileName varchar, p_UniqueFileName varchar, p_IsDeleted boolean,
+  p_Excluded boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_OverrideID, 0) > 0 THEN
+    UPDATE ClientArchitecturalDocuments SET ClientID = p_ClientID, DocID = p_DocID, StageID = p_StageID, ProcessID = p_ProcessID,
+      Description = p_Description, DocumentType = p_DocumentType, FileName = p_FileName, UniqueFileName = p_UniqueFileName,
+      IsDeleted = coalesce(p_IsDeleted, false), Excluded = coalesce(p_Excluded, false), ModifiedBy = p_UserID WHERE OverrideID = p_OverrideID;
+    NewID := p_OverrideID;
+  ELSE
+    INSERT INTO ClientArchitecturalDocuments (ClientID, DocID, StageID, ProcessID, Description, DocumentType, FileName, UniqueFileName,
+      IsDeleted, Excluded, ModifiedBy)
+    VALUES (p_ClientID, p_DocID, p_StageID, p_ProcessID, p_Description, p_DocumentType, p_FileName, p_UniqueFileName,
+      coalesce(p_IsDeleted, false), coalesce(p_Excluded, false), p_UserID) RETURNING OverrideID INTO NewID;
+  END IF;
+END $$;
+
+-- CaliberStandards.LoadArcDocs: "EXEC [LoadClientArchitecturalStageDocuments] <StageID>,<ClientID>" -> the stage's documents
+-- as the association has them (each with its override; ClientBased: the association's own).
+CREATE OR REPLACE FUNCTION LoadClientArchitecturalStageDocuments(p_StageID integer, p_ClientID integer)
+RETURNS TABLE (OverrideID integer, Excluded boolean, ClientBased boolean, ID integer, ProcessID integer, StageID integer, Description varchar,
+  DocumentType varchar, FileName varchar, UniqueFileName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(o.OverrideID, 0), coalesce(o.Excluded, false), coalesce(d.IsDeleted AND o.OverrideID IS NOT NULL, false), d.ID,
+    coalesce(o.ProcessID, d.ProcessID), coalesce(o.StageID, d.StageID), coalesce(o.Description, d.Description), coalesce(o.DocumentType, d.DocumentType),
+    coalesce(o.FileName, d.FileName), coalesce(o.UniqueFileName, d.UniqueFileName)
+  FROM ArchitecturalDocuments d LEFT JOIN ClientArchitecturalDocuments o ON o.DocID = d.ID AND o.ClientID = $2 AND NOT o.IsDeleted
+  WHERE (d.StageID = $1 OR o.StageID = $1) AND (NOT d.IsDeleted OR o.OverrideID IS NOT NULL)
+  ORDER BY d.ID
+$$;
+
+-- ArchitecturalStage.LoadRequiredItems: "EXEC [LoadArchitecturalRequiredItems] <StageID>" -> what the homeowner must hand in at
+-- the stage.
+CREATE OR REPLACE FUNCTION LoadArchitecturalRequiredItems(p_StageID integer)
+RETURNS TABLE (RequiredItemID integer, StageID integer, ProcessID integer, ClientID integer, ItemText text)
+LANGUAGE sql STABLE AS $$
+  SELECT r.RequiredItemID, r.StageID, r.ProcessID, r.ClientID, r.ItemText FROM ArchitecturalRequiredItems r
+  WHERE r.StageID = $1 AND NOT r.IsDeleted AND r.ClientID = 0 ORDER BY r.RequiredItemID
+$$;
+
+-- ArchitecturalRequiredItem.Save: "SaveArchitecturalRequiredItem" (@NewID out) adds (RequiredItemID 0) or changes one.
+CREATE OR REPLACE FUNCTION SaveArchitecturalRequiredItem(p_RequiredItemID integer, p_ProcessID integer, p_StageID integer, p_ClientID integer,
+  p_ItemText text, p_IsDeleted boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_RequiredItemID, 0) > 0 THEN
+    UPDATE ArchitecturalRequiredItems SET ProcessID = p_ProcessID, StageID = p_StageID, ClientID = coalesce(p_ClientID, 0), ItemText = p_ItemText,
+      IsDeleted = coalesce(p_IsDeleted, false), ModifiedBy = p_UserID WHERE RequiredItemID = p_RequiredItemID;
+    NewID := p_RequiredItemID;
+  ELSE
+    INSERT INTO ArchitecturalRequiredItems (ProcessID, StageID, ClientID, ItemText, IsDeleted, ModifiedBy)
+    VALUES (p_ProcessID, p_StageID, coalesce(p_ClientID, 0), p_ItemText, coalesce(p_IsDeleted, false), p_UserID) RETURNING RequiredItemID INTO NewID;
+  END IF;
+END $$;
+
+-- ArchitecturalRequiredItem.Save: "[SaveClientArchitecturalRequiredItem]" (@NewID out) adds (OverrideID 0) or changes an
+-- association's version of a required item.
+CREATE OR REPLACE FUNCTION SaveClientArchitecturalRequiredItem(p_OverrideID integer, p_ClientID integer, p_RequiredItemID integer, p_StageID integer,
+  p_ItemText text, p_Excluded boolean, p_IsDeleted boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_OverrideID, 0) > 0 THEN
+    UPDATE ClientArchitecturalRequiredItems SET ClientID = p_ClientID, RequiredItemID = p_RequiredItemID, StageID = p_StageID, ItemText = p_ItemText,
+      Excluded = coalesce(p_Excluded, false), IsDeleted = coalesce(p_IsDeleted, false), ModifiedBy = p_UserID WHERE OverrideID = p_OverrideID;
+    NewID := p_OverrideID;
+  ELSE
+    INSERT INTO ClientArchitecturalRequiredItems (ClientID, RequiredItemID, StageID, ItemText, Excluded, IsDeleted, ModifiedBy)
+    VALUES (p_ClientID, p_RequiredItemID, p_StageID, p_ItemText, coalesce(p_Excluded, false), coalesce(p_IsDeleted, false), p_UserID)
+    RETURNING OverrideID INTO NewID;
+  END IF;
+END $$;
+
+-- CaliberStandards.LoadRequiredItems: "EXEC [LoadClientArchitecturalRequiredItems] <StageID>,<ClientID>" -> the stage's required
+-- items as the association has them (each with its override; ClientBased: the association's own).
+CREATE OR REPLACE FUNCTION LoadClientArchitecturalRequiredItems(p_StageID integer, p_ClientID integer)
+RETURNS TABLE (OverrideID integer, Excluded boolean, ClientBased boolean, RequiredItemID integer, StageID integer, ProcessID integer,
+  ClientID integer, ItemText text)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(o.OverrideID, 0), coalesce(o.Excluded, false), r.ClientID <> 0, r.RequiredItemID, r.StageID, r.ProcessID, $2,
+    coalesce(o.ItemText, r.ItemText)
+  FROM ArchitecturalRequiredItems r LEFT JOIN ClientArchitecturalRequiredItems o ON o.RequiredItemID = r.RequiredItemID AND o.ClientID = $2 AND NOT o.IsDeleted
+  WHERE r.StageID = $1 AND NOT r.IsDeleted AND r.ClientID IN (0, $2)
+  ORDER BY r.RequiredItemID
+$$;
+
+-- ArchitecturalStage / CaliberStandards templates: "EXEC [LoadArchitecturalStageTemplates] <StageID>" and "EXEC
+-- [LoadFullArchitecturalStageTemplates] <StageID>" -> the stage's letter templates (the full form with the template's row);
+-- "EXEC [LoadClientArchitecturalStageTemplates] <StageID>,<ClientID>" and the full form -> the association's own list when it
+-- has one, else the stage's (with Excluded); "EXEC ClearClientStageArcTemplates <ClientID>,<StageID>" drops the association's
+-- list; "[SaveClientArchitecturalStageTemplate] @ClientID, @ProcessID, @StageID, @TemplateID, @Excluded" adds a template to it
+-- (ClientID 0: the stage's own list).
+CREATE OR REPLACE FUNCTION LoadArchitecturalStageTemplates(p_StageID integer) RETURNS TABLE (TemplateID integer, StageID integer, ProcessID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT s.TemplateID, s.StageID, s.ProcessID FROM ArchitecturalStageTemplates s WHERE s.StageID = $1 AND s.ClientID = 0 AND NOT s.Excluded ORDER BY s.ID
+$$;
+CREATE OR REPLACE FUNCTION LoadFullArchitecturalStageTemplates(p_StageID integer)
+RETURNS TABLE (TemplateID integer, StageID integer, ProcessID integer, Name varchar, FileName varchar, UsageType integer, ClientID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT s.TemplateID, s.StageID, s.ProcessID, t.Name::varchar, t.FileName::varchar, t.UsageType, t.ClientID
+  FROM ArchitecturalStageTemplates s JOIN Templates t ON t.TemplateID = s.TemplateID
+  WHERE s.StageID = $1 AND s.ClientID = 0 AND NOT s.Excluded ORDER BY s.ID
+$$;
+CREATE OR REPLACE FUNCTION LoadClientArchitecturalStageTemplates(p_StageID integer, p_ClientID integer)
+RETURNS TABLE (OverrideID integer, Excluded boolean, TemplateID integer, StageID integer, ProcessID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT CASE WHEN s.ClientID = 0 THEN 0 ELSE s.ID END, s.Excluded, s.TemplateID, s.StageID, s.ProcessID FROM ArchitecturalStageTemplates s
+  WHERE s.StageID = $1 AND s.ClientID = CASE WHEN EXISTS (SELECT 1 FROM ArchitecturalStageTemplates c WHERE c.StageID = $1 AND c.ClientID = $2)
+                                             THEN $2 ELSE 0 END
+  ORDER BY s.ID
+$$;
+CREATE OR REPLACE FUNCTION LoadFullClientArchitecturalStageTemplates(p_StageID integer, p_ClientID integer)
+RETURNS TABLE (OverrideID integer, Excluded boolean, TemplateID integer, StageID integer, ProcessID integer, Name varchar, FileName varchar,
+  UsageType integer, ClientID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT c.OverrideID, c.Excluded, c.TemplateID, c.StageID, c.ProcessID, t.Name::varchar, t.FileName::varchar, t.UsageType, t.ClientID
+  FROM LoadClientArchitecturalStageTemplates($1, $2) c JOIN Templates t ON t.TemplateID = c.TemplateID
+$$;
+CREATE OR REPLACE FUNCTION ClearClientStageArcTemplates(p_ClientID integer, p_StageID integer) RETURNS void
+LANGUAGE sql AS $$ DELETE FROM ArchitecturalStageTemplates WHERE ClientID = coalesce($1, 0) AND StageID = $2 $$;
+CREATE OR REPLACE FUNCTION SaveClientArchitecturalStageTemplate(p_ClientID integer, p_ProcessID integer, p_StageID integer, p_TemplateID integer,
+  p_Excluded boolean) RETURNS void
+LANGUAGE sql AS $$
+  INSERT INTO ArchitecturalStageTemplates (ClientID, ProcessID, StageID, TemplateID, Excluded) VALUES (coalesce($1, 0), $2, $3, $4, coalesce($5, false))
+$$;
+
+-- ===== A request's fees and actions =====
+
+-- ArchitecturalItem.LoadFees: "EXEC [LoadArchitecturalFees] <ArchitecturalID>" -> the fees charged on the request (the
+-- FeeCharged step actions and their AR transactions).
+CREATE OR REPLACE FUNCTION LoadArchitecturalFees(p_ArchitecturalID integer)
+RETURNS TABLE (FeeID integer, ArcItemID integer, PostingDate timestamp, Amount numeric, Description text, ARTransactionID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT a.ID, a.ArcItemID, t.PostingDate::timestamp, t.Amount, coalesce(t.Description::text, a.StepText), t.ARTransactionID
+  FROM ArcStepActions a JOIN ARTransactions t ON t.ARTransactionID = a.RefID
+  WHERE a.ArcItemID = $1 AND a.StepType = 7 AND NOT a.IsDeleted ORDER BY t.PostingDate, a.ID
+$$;
+
+-- ArcFee.Delete: "[DeleteArchitecturalFee] @FeeID, @UserID" takes the fee off the request (its transaction is reversed by
+-- the caller).
+CREATE OR REPLACE FUNCTION DeleteArchitecturalFee(p_FeeID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$ UPDATE ArcStepActions SET IsDeleted = true, ModifiedBy = $2 WHERE ID = $1 AND StepType = 7 $$;
+
+-- ArchitecturalAction.Save: "[SaveArchitecturalAction]" (@NewID out) adds (ArchitecturalActionID 0) or changes what was done on
+-- a request.
+CREATE OR REPLACE FUNCTION SaveArchitecturalAction(p_ArchitecturalActionID integer, p_ArchitecturalID integer, p_Action text, p_ActionDate timestamp,
+  p_ActionType integer, p_StageID integer, p_TemplateID integer, p_DocID integer, p_FeeID integer, p_RequiredItemID integer, p_IsDeleted boolean,
+  p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_ArchitecturalActionID, 0) > 0 THEN
+    UPDATE ArchitecturalActions SET ArchitecturalID = p_ArchitecturalID, Action = p_Action, ActionDate = p_ActionDate, ActionType = p_ActionType,
+      StageID = p_StageID, TemplateID = p_TemplateID, DocID = p_DocID, FeeID = p_FeeID, RequiredItemID = p_RequiredItemID,
+      IsDeleted = coalesce(p_IsDeleted, false) WHERE ArchitecturalActionID = p_ArchitecturalActionID;
+    NewID := p_ArchitecturalActionID;
+  ELSE
+    INSERT INTO ArchitecturalActions (ArchitecturalID, Action, ActionDate, ActionType, StageID, TemplateID, DocID, FeeID, RequiredItemID, IsDeleted, CreatedBy)
+    VALUES (p_ArchitecturalID, p_Action, p_ActionDate, p_ActionType, p_StageID, p_TemplateID, p_DocID, p_FeeID, p_RequiredItemID,
+      coalesce(p_IsDeleted, false), p_UserID) RETURNING ArchitecturalActionID INTO NewID;
+  END IF;
+END $$;
+
+-- ArchitecturalItem.LoadActions: "EXEC LoadArchitecturalActions <ArchitecturalID>" -> what was done on the request, with the
+-- names of its template, document, fee (the step that charged it) and required item, and its author.
+CREATE OR REPLACE FUNCTION LoadArchitecturalActions(p_ArchitecturalID integer)
+RETURNS TABLE (ArchitecturalActionID integer, ArchitecturalID integer, Action text, ActionDate timestamp, ActionType integer, StageID integer,
+  TemplateID integer, TemplateName varchar, DocID integer, DocName varchar, FeeID integer, FeeName text, FeeAmount numeric, RequiredItemID integer,
+  RequiredItemName text, AuthorName text)
+LANGUAGE sql STABLE AS $$
+  SELECT a.ArchitecturalActionID, a.ArchitecturalID, a.Action, a.ActionDate, a.ActionType, a.StageID, a.TemplateID, t.Name::varchar, a.DocID,
+    d.Description, a.FeeID, s.StepText, s.FeeAmount, a.RequiredItemID, r.ItemText, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, ''))
+  FROM ArchitecturalActions a LEFT JOIN Templates t ON t.TemplateID = a.TemplateID LEFT JOIN ArchitecturalDocuments d ON d.ID = a.DocID
+    LEFT JOIN ArcSteps s ON s.StepID = a.FeeID LEFT JOIN ArchitecturalRequiredItems r ON r.RequiredItemID = a.RequiredItemID
+    LEFT JOIN Employees e ON e.EmployeeID = a.CreatedBy
+  WHERE a.ArchitecturalID = $1 AND NOT a.IsDeleted ORDER BY a.ActionDate, a.ArchitecturalActionID
+$$;
+
+-- ===== An association's architectural settings (frmConfigClientArchitectural, ArchitecturalProcessing) =====
+
+-- "EXEC [LoadClientArchitecturalSettingsByClient] <ClientID>" -> the association's posting code for each fee type.
+CREATE OR REPLACE FUNCTION LoadClientArchitecturalSettingsByClient(p_ClientID integer)
+RETURNS TABLE (ClientID integer, FeeTypeID integer, PostingCodeID integer, FeeTypeName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT s.ClientID, s.FeeTypeID, s.PostingCodeID, f.FeeTypeName::varchar FROM ClientArchitecturalFeeTypeSettings s
+  LEFT JOIN ArchitecturalFeeTypes f ON f.FeeTypeID = s.FeeTypeID WHERE s.ClientID = $1 ORDER BY s.FeeTypeID
+$$;
+
+-- "EXEC [LoadArchitecturalClientSettings] <ClientID>" -> the architectural processes the association uses.
+CREATE OR REPLACE FUNCTION LoadArchitecturalClientSettings(p_ClientID integer) RETURNS TABLE (ClientID integer, ProcessID integer, ProcessName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.ClientID, a.ProcessID, p.ProcessName::varchar FROM ClientArchitecturalAssignments a LEFT JOIN NotificationProcesses p ON p.ProcessID = a.ProcessID
+  WHERE a.ClientID = $1 ORDER BY a.ProcessID
+$$;
+
+-- "EXEC [LoadClientArchitecturalOverrides] <ClientID>" -> the association's own stage settings.
+CREATE OR REPLACE FUNCTION LoadClientArchitecturalOverrides(p_ClientID integer)
+RETURNS TABLE (OverrideID integer, ClientID integer, ProcessID integer, StageID integer, Duration integer, DisplayOrder integer, AutoAdvance boolean,
+  AutoApprove boolean, AutoReject boolean, Excluded boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT o.OverrideID, o.ClientID, o.ProcessID, o.StageID, o.Duration, o.DisplayOrder, o.AutoAdvance, o.AutoApprove, o.AutoReject, o.Excluded
+  FROM ClientArchitecturalStageOverrides o WHERE o.ClientID = $1 AND NOT o.IsDeleted ORDER BY o.StageID, o.OverrideID
+$$;
+
+-- ArchitecturalStageOverride.Save: "SaveArchitecturalOverride" (@NewID out) adds (OverrideID 0) or changes an association's stage settings.
+CREATE OR REPLACE FUNCTION SaveArchitecturalOverride(p_OverrideID integer, p_ClientID integer, p_ProcessID integer, p_StageID integer, p_Duration integer,
+  p_AutoAdvance boolean, p_AutoApprove boolean, p_AutoReject boolean, p_DisplayOrder integer, p_Excluded boolean, p_IsDeleted boolean, p_UserID integer,
+  OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_OverrideID, 0) > 0 THEN
+    UPDATE ClientArchitecturalStageOverrides SET ClientID = p_ClientID, ProcessID = p_ProcessID, StageID = p_StageID, Duration = p_Duration,
+      AutoAdvance = coalesce(p_AutoAdvance, false), AutoApprove = coalesce(p_AutoApprove, false), AutoReject = coalesce(p_AutoReject, false),
+      DisplayOrder = p_DisplayOrder, Excluded = coalesce(p_Excluded, false), IsDeleted = coalesce(p_IsDeleted, false), ModifiedBy = p_UserID
+    WHERE OverrideID = p_OverrideID;
+    NewID := p_OverrideID;
+  ELSE
+    INSERT INTO ClientArchitecturalStageOverrides (ClientID, ProcessID, StageID, Duration, AutoAdvance, AutoApprove, AutoReject, DisplayOrder, Excluded,
+      IsDeleted, ModifiedBy)
+    VALUES (p_ClientID, p_ProcessID, p_StageID, p_Duration, coalesce(p_AutoAdvance, false), coalesce(p_AutoApprove, false), coalesce(p_AutoReject, false),
+      p_DisplayOrder, coalesce(p_Excluded, false), coalesce(p_IsDeleted, false), p_UserID) RETURNING OverrideID INTO NewID;
+  END IF;
+END $$;
+
+-- "EXEC [LoadClientArchitecturalAppliesToTypes] <ClientID>,<ProcessID>" -> the association's choice of request types for the
+-- process (TypeID, Excluded); "EXEC [LoadAllClientArchitecturalAppliesToTypes] <ClientID>" -> for all its processes.
+CREATE OR REPLACE FUNCTION LoadClientArchitecturalAppliesToTypes(p_ClientID integer, p_ProcessID integer)
+RETURNS TABLE (OverrideID integer, ProcessID integer, ClientID integer, TypeID integer, Excluded boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT o.OverrideID, o.ProcessID, o.ClientID, o.TypeID, o.Excluded FROM ClientArchitecturalTypeOverrides o
+  WHERE o.ClientID = $1 AND o.ProcessID = $2 AND NOT o.IsDeleted ORDER BY o.TypeID
+$$;
+CREATE OR REPLACE FUNCTION LoadAllClientArchitecturalAppliesToTypes(p_ClientID integer)
+RETURNS TABLE (OverrideID integer, ProcessID integer, ClientID integer, TypeID integer, Excluded boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT o.OverrideID, o.ProcessID, o.ClientID, o.TypeID, o.Excluded FROM ClientArchitecturalTypeOverrides o
+  WHERE o.ClientID = $1 AND NOT o.IsDeleted ORDER BY o.ProcessID, o.TypeID
+$$;
+
+-- frmArchitecturalProcessSelector: "EXEC [LoadAllArchitecturalProcess_Types]" -> the request types of every process (ProcessID, TypeID).
+CREATE OR REPLACE FUNCTION LoadAllArchitecturalProcess_Types() RETURNS TABLE (ProcessID integer, TypeID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT l.ProcessID, l.TypeID FROM ArcProcessTypeLinks l JOIN NotificationProcesses p ON p.ProcessID = l.ProcessID AND NOT p.IsDeleted
+  ORDER BY l.ProcessID, l.TypeID
+$$;
+
+-- ArcTypeOverride.Save: "[SaveClientArchitecturalType] @OverrideID, @ProcessID, @ClientID, @TypeID, @Excluded, @IsDeleted" (flags
+-- as 1/0) keeps whether the association's request type takes the process.
+CREATE OR REPLACE FUNCTION SaveClientArchitecturalType(p_OverrideID integer, p_ProcessID integer, p_ClientID integer, p_TypeID integer,
+  p_Excluded integer, p_IsDeleted integer) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE ClientArchitecturalTypeOverrides SET Excluded = coalesce(p_Excluded, 0) <> 0, IsDeleted = coalesce(p_IsDeleted, 0) <> 0
+  WHERE (coalesce(p_OverrideID, 0) > 0 AND OverrideID = p_OverrideID)
+     OR (coalesce(p_OverrideID, 0) <= 0 AND ProcessID = p_ProcessID AND ClientID = p_ClientID AND TypeID = p_TypeID);
+  IF NOT FOUND THEN
+    INSERT INTO ClientArchitecturalTypeOverrides (ProcessID, ClientID, TypeID, Excluded, IsDeleted)
+    VALUES (p_ProcessID, p_ClientID, p_TypeID, coalesce(p_Excluded, 0) <> 0, coalesce(p_IsDeleted, 0) <> 0);
+  END IF;
+END $$;
+
+-- ===== Who an architectural request's notices go to =====
+
+-- ArchitecturalProcessing / frmArchitectural: "[GetArcNotificationContacts] @UnitAccountID" and "[SM_GetArcNotificationContacts]
+-- @UnitAccountID" -> the account's owners with their e-mail addresses (Emails, ';'-joined) and names.
+CREATE OR REPLACE FUNCTION GetArcNotificationContacts(p_UnitAccountID integer) RETURNS TABLE (ContactID integer, DisplayName varchar, Emails text)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ContactID, c.DisplayName::varchar, concat_ws(';', nullif(trim(c.Email1), ''), nullif(trim(c.Email2), ''))
+  FROM LinkContactToUnitAccount l JOIN Contacts c ON c.ContactID = l.ContactID
+  WHERE l.UnitAccountID = $1 ORDER BY l.IsPrimary DESC, c.ContactID
+$$;
+CREATE OR REPLACE FUNCTION SM_GetArcNotificationContacts(p_UnitAccountID integer) RETURNS TABLE (ContactID integer, DisplayName varchar, Emails text)
+LANGUAGE sql STABLE AS $$ SELECT * FROM GetArcNotificationContacts($1) $$;
+
+-- "[GetClientContactNotificationRecipients] @RefType, @RefID" -> the architectural committee members (the association's contact
+-- groups marked ArcCommittee) of the request RefID's association, with their first two e-mail addresses.
+CREATE OR REPLACE FUNCTION GetClientContactNotificationRecipients(p_RefType integer, p_RefID integer)
+RETURNS TABLE (ClientContactID integer, Name varchar, Email1 varchar, Email2 varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT cc.ClientContactID, cc.Name::varchar,
+    (SELECT e.Email::varchar FROM Emails e WHERE e.RefType = 25 AND e.RefID = cc.ClientContactID AND NOT e.IsDeleted ORDER BY e.IsPrimary DESC, e.EmailID LIMIT 1),
+    (SELECT e.Email::varchar FROM Emails e WHERE e.RefType = 25 AND e.RefID = cc.ClientContactID AND NOT e.IsDeleted ORDER BY e.IsPrimary DESC, e.EmailID OFFSET 1 LIMIT 1)
+  FROM ClientContacts cc
+  WHERE cc.ClientContactID IN (SELECT l.ContactID FROM LinkContactToContactGroup l JOIN ContactGroups g ON g.GroupID = l.ContactGroupID
+                               WHERE g.ArcCommittee AND NOT g.IsDeleted AND NOT l.IsDeleted
+                                 AND g.ClientID = (SELECT a.ClientID FROM ArchitecturalItems a WHERE a.ArchitecturalID = $2))
+  ORDER BY cc.Name
+$$;
+
+-- frmBoardApprovalOptions: "[LoadArcClientContacts] @ClientID, @ArcOnly" -> the association's contacts (ArcOnly: only the
+-- architectural committee members) (ClientContactID, ContactName).
+CREATE OR REPLACE FUNCTION LoadArcClientContacts(p_ClientID integer, p_ArcOnly boolean) RETURNS TABLE (ClientContactID integer, ContactName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT cc.ClientContactID, cc.Name::varchar FROM ClientContacts cc
+  WHERE cc.ClientID = $1 AND NOT coalesce(cc.IsDeleted, false)
+    AND (NOT coalesce($2, false) OR cc.ClientContactID IN (SELECT l.ContactID FROM LinkContactToContactGroup l JOIN ContactGroups g ON g.GroupID = l.ContactGroupID
+                                                          WHERE g.ClientID = $1 AND g.ArcCommittee AND NOT g.IsDeleted AND NOT l.IsDeleted))
+  ORDER BY cc.Name
+$$;
+
+-- frmArchitectural (a printed letter's step): "[LoadArcStep] @StepID" -> the step.
+CREATE OR REPLACE FUNCTION LoadArcStep(p_StepID integer) RETURNS SETOF ArcStepDetail
+LANGUAGE sql STABLE AS $$ SELECT * FROM ArcStepDetail s WHERE s.StepID = $1 $$;
+
+-- frmArchitectural: "EXEC [GetARTransactionFromID] <ARTransactionID>" -> the AR transaction (a fee charged on the request).
+CREATE OR REPLACE FUNCTION GetARTransactionFromID(p_ARTransactionID integer) RETURNS SETOF ARTransactionDetail
+LANGUAGE sql STABLE AS $$ SELECT * FROM ARTransactionDetail a WHERE a.ARTransactionID = $1 $$;
+
+-- ArchitecturalProcessing: "EXEC LoadPostingCode <PostingCodeID>" -> the posting code a fee is charged with.
+CREATE OR REPLACE FUNCTION LoadPostingCode(p_PostingCodeID integer) RETURNS SETOF PostingCodeDetail
+LANGUAGE sql STABLE AS $$ SELECT * FROM PostingCodeDetail pc WHERE pc.PostingCodeID = $1 $$;
+
+-- ArchitecturalItem.LoadPrintedDocuments: "EXEC [LoadArchitecturalPrintedDocument] <ArchitecturalID>" -> the letters printed for the
+-- request (the step actions whose RefID is a printed document: PDOCID, the template's Name, the action's text as DisplayName).
+CREATE OR REPLACE FUNCTION LoadArchitecturalPrintedDocument(p_ArchitecturalID integer)
+RETURNS TABLE (PDOCID integer, Name varchar, DisplayName text, ActionDate timestamp, TemplateID integer, StepID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT p.PDocID, t.Name::varchar, a.StepText, a.ActionDate, p.TemplateID, a.StepID
+  FROM ArcStepActions a JOIN PrintedDocuments p ON p.PDocID = a.RefID AND NOT coalesce(p.IsDeleted, false)
+    LEFT JOIN Templates t ON t.TemplateID = p.TemplateID
+  WHERE a.ArcItemID = $1 AND NOT a.IsDeleted AND a.StepType IN (3, 9, 15, 32, 38, 51) ORDER BY a.ActionDate, a.ID
+$$;
+
+-- 062 frmSelectTemplate: "EXEC ARC_LoadArchitecturalTemplates" -> the architectural letter templates (usage 4) (TemplateID, Name).
+CREATE OR REPLACE FUNCTION ARC_LoadArchitecturalTemplates() RETURNS TABLE (TemplateID integer, Name varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT t.TemplateID, t.Name::varchar FROM Templates t WHERE t.UsageType = 4 AND NOT t.IsDeleted ORDER BY t.Name
+$$;
+
+-- 062 frmCheckedlistItem: "EXEC [Load_ArchitecturalDocs]" -> every stage document (a step may send one).
+CREATE OR REPLACE FUNCTION Load_ArchitecturalDocs()
+RETURNS TABLE (ID integer, ProcessID integer, StageID integer, Description varchar, DocumentType varchar, FileName varchar, UniqueFileName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT d.ID, d.ProcessID, d.StageID, d.Description, d.DocumentType, d.FileName, d.UniqueFileName FROM ArchitecturalDocuments d
+  WHERE NOT d.IsDeleted ORDER BY d.Description, d.ID
+$$;
+
+-- frmTemplatesCE, frmCheckedlistItem, frmFieldCodeChooser...: "EXEC LoadFieldCodes <FieldCodeType>" -> the field codes of the kind
+-- (-1: all).
+CREATE OR REPLACE FUNCTION LoadFieldCodes(p_FieldCodeType integer) RETURNS SETOF FieldCodes
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM FieldCodes f WHERE NOT f.IsDeleted AND (coalesce($1, -1) = -1 OR f.FieldCodeType = $1) ORDER BY f.Code
+$$;
+
+-- A template as Template's constructor reads it (FileExists: a file is named; who and when made or changed it are not kept).
+DROP VIEW IF EXISTS TemplateRow CASCADE;
+CREATE VIEW TemplateRow AS
+  SELECT t.*, coalesce(t.FileName, '') <> '' AS FileExists, NULL::integer AS CreatedBy, NULL::timestamp AS DateCreated,
+    NULL::timestamp AS LastModified, NULL::integer AS ModifiedBy
+  FROM Templates t;
+
+-- frmTemplatesCE, 062 frmStage: "EXEC LoadTemplate <TemplateID>" -> the template.
+CREATE OR REPLACE FUNCTION LoadTemplate(p_TemplateID integer) RETURNS SETOF TemplateRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM TemplateRow t WHERE t.TemplateID = $1 $$;
