@@ -1,0 +1,30 @@
+-- Sample rows of the printing jobs of the group 'reports': the third-party printing providers (their
+-- PrinterIDs are the PrintingProviders values), the job types (Assignment.PrintJobTypes) and the options
+-- each provider offers. The tables the printing jobs fill are emptied first, so a reload starts clean.
+TRUNCATE ThirdPartyPrinters, ThirdPartyPrinterJobTypes, ThirdPartyPrinterOptions, ThirdPartyPrinterAssignments,
+         ThirdPartyPrinterAssignedOptions, ThirdPartyPrinterAccountInfo, ThirdPartyPrintOrders, PrintErrorLog RESTART IDENTITY;
+
+INSERT INTO ThirdPartyPrinters (PrinterID, Name, PossibleStatuses) VALUES
+  (1, 'LetterStream', 'Received;Printed;Mailed;'), (2, 'Optimal Outsource', 'Received;Mailed;'),
+  (3, 'Page-per-Page', 'Received;Printed;Mailed;'), (4, 'SouthData', 'Received;Mailed;'),
+  (5, 'HOAMailers', 'Received;Mailed;'), (6, 'Bank-A-Count', 'Received;Mailed;');
+SELECT setval('thirdpartyprinters_printerid_seq', 6);
+
+INSERT INTO ThirdPartyPrinterJobTypes (JobTypeID, JobType) VALUES
+  (1, 'Compliance'), (2, 'Maintenance'), (3, 'Miscellaneous'), (4, 'Statements'), (5, 'Coupons'), (6, 'Delinquency'),
+  (7, 'Client Coupon'), (8, 'Automated Statement Mailing'), (9, 'Collection Letter');
+SELECT setval('thirdpartyprinterjobtypes_jobtypeid_seq', 9);
+
+INSERT INTO ThirdPartyPrinterOptions (PrinterID, Name, PossibleValues, DefaultValue, DisplayOrder) VALUES
+  (1, 'mail type', 'first class, certified', 'first class', 1), (1, 'paper', 'white, recycled', 'white', 2),
+  (1, 'cover sheet', 'True, False', 'False', 3), (1, 'duplex', 'True, False', 'False', 4),
+  (1, 'colored ink', 'True, False', 'False', 5), (1, 'return envelope', 'True, False', 'False', 6),
+  (1, 'affidavit', 'True, False', 'False', 7),
+  (2, 'mail type', 'first class, certified', 'first class', 1), (2, 'color printing', 'True, False', 'False', 2),
+  (3, 'postage', 'first class, certified', 'first class', 1), (3, 'paper color', 'white, ivory', 'white', 2),
+  (3, 'colored ink', 'True, False', 'False', 3), (3, 'double-sided', 'True, False', 'False', 4),
+  (3, 'rush order', 'True, False', 'False', 5), (3, 'instructions', '', '', 6),
+  (4, 'postage', 'first class, certified', 'first class', 1), (4, 'paper color', 'white, ivory', 'white', 2),
+  (4, 'colored ink', 'True, False', 'False', 3), (4, 'double-sided', 'True, False', 'False', 4),
+  (5, 'certified-hm', 'True, False', 'False', 1), (5, 'duplex-hm', 'True, False', 'False', 2),
+  (5, 'color-hm', 'True, False', 'False', 3), (5, 'include return envelopes-hm', 'True, False', 'False', 4);
