@@ -187,3 +187,99 @@ RETURNS void LANGUAGE sql AS $$
   INSERT INTO PrintErrorLog (RefType, RefID, ErrorType, ErrorMessage, StackTrace, UserID, MachineName, MachineUser)
   VALUES ($1, $2, $3, $4, $5, $6, $7, $8)
 $$;
+
+-- ---------------------------------------------------------------------------------------------
+-- Printing (074): letters' e-mail parameters, the coupon's bank, amounts due, address labels.
+
+-- The e-mail details of a letter: the recipient (RecipientType 10 an employee, 14 a vendor, any other a
+-- contact), the association and its manager.
+CREATE OR REPLACE FUNCTION rprt_letter_email_parameters(RecipientType integer, RecipientID integer, ClientID integer, GroupID integer)
+RETURNS TABLE (RecipientEmail varchar, RecipientName varchar, ClientName varchar, ManagerName varchar, ManagerEmail varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT r.Email::varchar, r.Name::varchar, c.ClientName::varchar,
+    NULLIF(trim(COALESCE(m.FirstName, '') || ' ' || COALESCE(m.LastName, '')), '')::varchar, m.Email::varchar
+  FROM (SELECT e.Email, trim(COALESCE(e.FirstName, '') || ' ' || COALESCE(e.LastName, '')) AS Name FROM Employees e WHERE $1 = 10 AND e.EmployeeID = $2
+        UNION ALL SELECT v.Email, COALESCE(v.CompanyName, v.VendorName) FROM Vendors v WHERE $1 = 14 AND v.VendorID = $2
+        UNION ALL SELECT COALESCE(NULLIF(k.Email1, ''), NULLIF(k.Email, ''),
+                                 (SELECT x.Email FROM Emails x WHERE x.RefType = 24 AND x.RefID = k.ContactID AND NOT x.IsDeleted ORDER BY x.IsPrimary DESC NULLS LAST, x.EmailID LIMIT 1)),
+                        COALESCE(NULLIF(k.DisplayName, ''), trim(COALESCE(k.FirstName1, k.FirstName, '') || ' ' || COALESCE(k.LastName1, k.LastName, '')))
+                 FROM Contacts k WHERE $1 NOT IN (10, 14) AND k.ContactID = $2) r
+  LEFT JOIN Clients c ON c.ClientID = $3
+  LEFT JOIN Employees m ON m.EmployeeID = c.ManagerID
+$$;
+
+-- Functions.GetEmailParameters: "EXEC GetLetterEmailParameters <RecipientType>, <RecipientID>, <ClientID>, <GroupID>".
+CREATE OR REPLACE FUNCTION GetLetterEmailParameters(RecipientType integer, RecipientID integer, ClientID integer, GroupID integer)
+RETURNS TABLE (RecipientEmail varchar, RecipientName varchar, ClientName varchar, ManagerName varchar, ManagerEmail varchar)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rprt_letter_email_parameters($1, $2, $3, $4) $$;
+
+-- Functions.GetDelinquencyEmailParameters: the same for a delinquency letter.
+CREATE OR REPLACE FUNCTION GetDelinquencyLetterEmailParameters(RecipientType integer, RecipientID integer, ClientID integer, GroupID integer)
+RETURNS TABLE (RecipientEmail varchar, RecipientName varchar, ClientName varchar, ManagerName varchar, ManagerEmail varchar)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rprt_letter_email_parameters($1, $2, $3, $4) $$;
+
+-- Coupons and statements: "EXEC [LoadDefaultAutomationBankAccount] <ClientID>" -> the bank of the
+-- association's automation (ACH) bank account, else its first operating account, with the association's
+-- legal name and statement settings (Bank(row), CouponSettingID, LegalName, ClientStatementNote, ...).
+CREATE OR REPLACE FUNCTION LoadDefaultAutomationBankAccount(ClientID integer)
+RETURNS TABLE (BankID integer, Name varchar, Branch varchar, BranchIdentifier varchar, Office varchar, Contact varchar, Address1 varchar,
+  Address2 varchar, City varchar, State varchar, Zip varchar, Country varchar, Phone varchar, Fax varchar, Mobile varchar,
+  RoutingNumber varchar, DepositRoutingNumber varchar, AltDestinationRoutingNumber varchar, Fractional varchar, RemitAddress1 varchar,
+  RemitAddress2 varchar, RemitCity varchar, RemitState varchar, RemitZip varchar, RemitCountry varchar, BankFormatID integer,
+  ACHCompanyIDType integer, BulkSettingID integer, CouponSettingID integer, CustomFileID integer, LockboxType integer, ScanLineType integer,
+  PPOutputType integer, MgmtCoID varchar, CABMOHUname varchar, CABMOHPword varchar, RemoveTAcctExtension boolean, UnbalancedACH boolean,
+  UseAdvancedIntegration boolean, UseCheckaltIntegration boolean, AccountID integer, AccountNumber varchar, BankAccountNumber varchar,
+  LegalName varchar, ClientStatementNote text, UseDefaultStatementSettings boolean, ZeroBalanceStatements boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT b.BankID, b.Name::varchar, b.Branch::varchar, b.BranchIdentifier::varchar, b.Office::varchar, b.Contact::varchar, b.Address1::varchar,
+    b.Address2::varchar, b.City::varchar, b.State::varchar, b.Zip::varchar, b.Country::varchar, b.Phone::varchar, b.Fax::varchar, b.Mobile::varchar,
+    b.RoutingNumber::varchar, b.DepositRoutingNumber::varchar, b.AltDestinationRoutingNumber::varchar, b.Fractional::varchar, b.RemitAddress1::varchar,
+    b.RemitAddress2::varchar, b.RemitCity::varchar, b.RemitState::varchar, b.RemitZip::varchar, b.RemitCountry::varchar, b.BankFormatID,
+    b.ACHCompanyIDType, b.BulkSettingID, b.CouponSettingID, b.CustomFileID, b.LockboxType, b.ScanLineType,
+    b.PPOutputType, b.MgmtCoID::varchar, b.CABMOHUname::varchar, b.CABMOHPword::varchar, b.RemoveTAcctExtension, b.UnbalancedACH,
+    b.UseAdvancedIntegration, b.UseCheckaltIntegration, a.AccountID, a.AccountNumber::varchar, a.BankAccountNumber::varchar,
+    COALESCE(NULLIF(c.LegalName, ''), c.ClientName)::varchar, c.StatementNote::text, COALESCE(c.UseDefaultStatementSettings, true),
+    COALESCE(c.ZeroBalanceStatements, false)
+  FROM Accounts a JOIN Banks b ON b.BankID = a.BankID AND NOT COALESCE(b.IsDeleted, false)
+  JOIN Clients c ON c.ClientID = a.ClientID
+  WHERE a.ClientID = $1 AND COALESCE(a.BankID, 0) > 0 AND NOT a.IsDeleted AND NOT COALESCE(a.Inactive, false)
+  ORDER BY COALESCE(a.ACHAccount, false) DESC, COALESCE(a.Reserve, false), a.AccountNumber
+  LIMIT 1
+$$;
+
+-- PrintEngine: "EXEC GetTotalAmountDue <UnitAccountID>" -> the account's balance (scalar).
+CREATE OR REPLACE FUNCTION GetTotalAmountDue(UnitAccountID integer)
+RETURNS TABLE (TotalAmountDue numeric) LANGUAGE sql STABLE AS $$ SELECT ua_balance($1) $$;
+
+-- Address labels of a homeowner letter: "EXEC GetAddressLabelInfoForContactID2 <ContactID>, <UnitID>, 0" ->
+-- the contact's mailing address, with the given home's address (else the contact's account's home).
+CREATE OR REPLACE FUNCTION GetAddressLabelInfoForContactID2(ContactID integer, UnitID integer, Option integer)
+RETURNS TABLE (ContactID integer, DisplayName varchar, FirstName1 varchar, LastName1 varchar, Entity varchar, InCareOf varchar,
+  Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar, UnitNumber varchar, Country varchar,
+  UnitAddress1 varchar, UnitAddress2 varchar, UnitCity varchar, UnitState varchar, UnitZipCode varchar, UnitUnitNumber varchar,
+  UnitCountry varchar, AccountNumber varchar, LotNumber varchar, ClientCode varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ContactID, c.DisplayName::varchar, c.FirstName1::varchar, c.LastName1::varchar, c.Entity::varchar, c.InCareOf::varchar,
+         c.Address1::varchar, c.Address2::varchar, c.City::varchar, c.State::varchar, c.ZipCode::varchar, c.UnitNumber::varchar, c.Country::varchar,
+         u.Address1::varchar, u.Address2::varchar, u.City::varchar, u.State::varchar, u.ZipCode::varchar, u.UnitNumber::varchar, u.Country::varchar,
+         ua.AccountNumber::varchar, u.LotNumber::varchar, cl.ClientCode::varchar
+  FROM Contacts c
+  LEFT JOIN LATERAL (SELECT x.UnitAccountID FROM LinkContactToUnitAccount x JOIN UnitAccounts y ON y.UnitAccountID = x.UnitAccountID
+                     WHERE x.ContactID = c.ContactID ORDER BY (y.UnitID = $2) DESC, x.UnitAccountID LIMIT 1) l ON true
+  LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = COALESCE(l.UnitAccountID, c.UnitAccountID)
+  LEFT JOIN Units u ON u.UnitID = COALESCE(NULLIF($2, 0), ua.UnitID, c.UnitID)
+  LEFT JOIN Clients cl ON cl.ClientID = u.ClientID
+  WHERE c.ContactID = $1
+$$;
+
+-- Address labels: "EXEC [GetAddressLabelInfoForClientContactID] <ClientContactID>" -> the association
+-- contact's name and address.
+CREATE OR REPLACE FUNCTION GetAddressLabelInfoForClientContactID(ClientContactID integer)
+RETURNS TABLE (ClientContactID integer, DisplayName varchar, Name varchar, Title varchar, Address1 varchar, Address2 varchar, City varchar,
+  State varchar, ZipCode varchar, UnitNumber varchar, Country varchar, ClientCode varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT cc.ClientContactID, cc.Name::varchar, cc.Name::varchar, cc.Company::varchar, cc.Address1::varchar, cc.Address2::varchar, cc.City::varchar,
+    cc.State::varchar, cc.ZipCode::varchar, cc.UnitNumber::varchar, cc.Country::varchar, cl.ClientCode::varchar
+  FROM ClientContacts cc LEFT JOIN Clients cl ON cl.ClientID = cc.ClientID
+  WHERE cc.ClientContactID = $1 AND NOT COALESCE(cc.IsDeleted, false)
+$$;

@@ -1,19 +1,17 @@
--- Sample rows of the printing jobs of the group 'reports': the third-party printing providers (their
--- PrinterIDs are the PrintingProviders values), the job types (Assignment.PrintJobTypes) and the options
+-- Sample rows of the printing jobs of the group 'reports': the third-party printing providers (in the order
+-- of the PrintingProviders values, their PrinterIDs), the job types (Assignment.PrintJobTypes) and the options
 -- each provider offers. The tables the printing jobs fill are emptied first, so a reload starts clean.
 TRUNCATE ThirdPartyPrinters, ThirdPartyPrinterJobTypes, ThirdPartyPrinterOptions, ThirdPartyPrinterAssignments,
          ThirdPartyPrinterAssignedOptions, ThirdPartyPrinterAccountInfo, ThirdPartyPrintOrders, PrintErrorLog RESTART IDENTITY;
 
-INSERT INTO ThirdPartyPrinters (PrinterID, Name, PossibleStatuses) VALUES
-  (1, 'LetterStream', 'Received;Printed;Mailed;'), (2, 'Optimal Outsource', 'Received;Mailed;'),
-  (3, 'Page-per-Page', 'Received;Printed;Mailed;'), (4, 'SouthData', 'Received;Mailed;'),
-  (5, 'HOAMailers', 'Received;Mailed;'), (6, 'Bank-A-Count', 'Received;Mailed;');
-SELECT setval('thirdpartyprinters_printerid_seq', 6);
+INSERT INTO ThirdPartyPrinters (Name, PossibleStatuses) VALUES
+  ('LetterStream', 'Received;Printed;Mailed;'), ('Optimal Outsource', 'Received;Mailed;'),
+  ('Page-per-Page', 'Received;Printed;Mailed;'), ('SouthData', 'Received;Mailed;'),
+  ('HOAMailers', 'Received;Mailed;'), ('Bank-A-Count', 'Received;Mailed;');
 
-INSERT INTO ThirdPartyPrinterJobTypes (JobTypeID, JobType) VALUES
-  (1, 'Compliance'), (2, 'Maintenance'), (3, 'Miscellaneous'), (4, 'Statements'), (5, 'Coupons'), (6, 'Delinquency'),
-  (7, 'Client Coupon'), (8, 'Automated Statement Mailing'), (9, 'Collection Letter');
-SELECT setval('thirdpartyprinterjobtypes_jobtypeid_seq', 9);
+INSERT INTO ThirdPartyPrinterJobTypes (JobType) VALUES
+  ('Compliance'), ('Maintenance'), ('Miscellaneous'), ('Statements'), ('Coupons'), ('Delinquency'),
+  ('Client Coupon'), ('Automated Statement Mailing'), ('Collection Letter');
 
 INSERT INTO ThirdPartyPrinterOptions (PrinterID, Name, PossibleValues, DefaultValue, DisplayOrder) VALUES
   (1, 'mail type', 'first class, certified', 'first class', 1), (1, 'paper', 'white, recycled', 'white', 2),
