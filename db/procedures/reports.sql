@@ -283,3 +283,122 @@ LANGUAGE sql STABLE AS $$
   FROM ClientContacts cc LEFT JOIN Clients cl ON cl.ClientID = cc.ClientID
   WHERE cc.ClientContactID = $1 AND NOT COALESCE(cc.IsDeleted, false)
 $$;
+
+-- ---------------------------------------------------------------------------------------------
+-- The report forms of 005: clients and ACH data of the report runner, the client reports
+-- configurator, e-mailed reports, address label options, the account notes report.
+
+-- The clients an employee works for: those of the employee's divisions (every client when the
+-- employee has no division assignment).
+CREATE OR REPLACE FUNCTION rprt_assigned_clients(UserID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, ClientCode varchar) LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName::varchar, c.ClientCode::varchar FROM Clients c
+  WHERE NOT c.IsDeleted AND (NOT EXISTS (SELECT 1 FROM DivisionEmployeeAssignments d WHERE d.EmployeeID = $1)
+    OR COALESCE(c.DivisionID, 0) = 0 OR c.DivisionID IN (SELECT d.DivisionID FROM DivisionEmployeeAssignments d WHERE d.EmployeeID = $1))
+  ORDER BY c.ClientName
+$$;
+
+-- frmReports_WinForms (vendor activity report): "EXEC [LoadAssignedClientsShort] <UserID>".
+CREATE OR REPLACE FUNCTION LoadAssignedClientsShort(UserID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, ClientCode varchar) LANGUAGE sql STABLE AS $$
+  SELECT a.* FROM rprt_assigned_clients($1) a JOIN Clients c ON c.ClientID = a.ClientID WHERE NOT c.InActive
+$$;
+
+-- frmSuperReportViewer (export to the portal): "EXEC ValidateExportToWebUsage <ClientID>, <UserID>" ->
+-- whether the employee works for the client (scalar).
+CREATE OR REPLACE FUNCTION ValidateExportToWebUsage(ClientID integer, UserID integer)
+RETURNS TABLE (Authorized boolean) LANGUAGE sql STABLE AS $$
+  SELECT EXISTS (SELECT 1 FROM rprt_assigned_clients($2) a WHERE a.ClientID = $1)
+    AND EXISTS (SELECT 1 FROM Employees e WHERE e.EmployeeID = $2 AND NOT e.IsDeleted)
+$$;
+
+-- frmReports_WinForms (ACH report): "EXEC [GetAllACHDataWithDetail]" -> every active ACH draft
+-- definition with its association, account, owner and payment plans.
+CREATE OR REPLACE FUNCTION GetAllACHDataWithDetail()
+RETURNS TABLE ("Client" varchar, "Client Code" varchar, "Account Number" varchar, "Name" varchar, "Bank Name" varchar,
+  "Routing Number" varchar, "Bank Account Number" varchar, "Account Type" integer, "Active" boolean, "Payment Plans" text,
+  "Date Created" timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientName::varchar, c.ClientCode::varchar, ua.AccountNumber::varchar,
+    COALESCE(NULLIF(d.Name, ''), k.DisplayName, trim(COALESCE(k.FirstName1, '') || ' ' || COALESCE(k.LastName1, '')))::varchar,
+    d.BankName::varchar, d.RoutingNumber::varchar, d.AccountNumber::varchar, d.AccountType, d.IsActive,
+    (SELECT string_agg(p.Name, ', ' ORDER BY p.ACHPaymentPlanID) FROM ACHPaymentPlans p
+      WHERE p.ACHDefinitionID = d.ACHDefinitionID AND NOT p.IsDeleted AND COALESCE(p.IsActive, true)),
+    d.DateCreated
+  FROM ACHDefinitions d
+  JOIN UnitAccounts ua ON ua.UnitAccountID = d.UnitAccountID
+  JOIN Clients c ON c.ClientID = ua.ClientID
+  LEFT JOIN Contacts k ON k.ContactID = d.ContactID
+  WHERE NOT d.IsDeleted
+  ORDER BY c.ClientName, ua.AccountNumber
+$$;
+
+-- frmClientReportsConfigurator (the defaults, client 0): "EXEC ClearReportSettings" clears the stored
+-- default report list before it is saved again.
+CREATE OR REPLACE FUNCTION ClearReportSettings()
+RETURNS void LANGUAGE sql AS $$ DELETE FROM Client_Reports r WHERE r.ClientID = 0 $$;
+
+-- frmClientReportsConfigurator: "[ClientReportAffectedItems]" -> the clients and the employees holding
+-- their own report lists (which a change of the defaults may be propagated to), as two result sets
+-- handed over as cursors.
+CREATE OR REPLACE FUNCTION ClientReportAffectedItems()
+RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+BEGIN
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'clientreportaffecteditems_clients') THEN EXECUTE 'CLOSE clientreportaffecteditems_clients'; END IF;
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'clientreportaffecteditems_users') THEN EXECUTE 'CLOSE clientreportaffecteditems_users'; END IF;
+  EXECUTE 'DECLARE clientreportaffecteditems_clients CURSOR WITH HOLD FOR
+    SELECT c.ClientID, c.ClientName FROM Clients c
+    WHERE EXISTS (SELECT 1 FROM Client_Reports r WHERE r.ClientID = c.ClientID) ORDER BY c.ClientName';
+  EXECUTE 'DECLARE clientreportaffecteditems_users CURSOR WITH HOLD FOR
+    SELECT e.EmployeeID, trim(COALESCE(e.FirstName, '''') || '' '' || COALESCE(e.LastName, '''')) AS Employee FROM Employees e
+    WHERE EXISTS (SELECT 1 FROM Client_Reports r WHERE r.UserID = e.EmployeeID AND r.ClientID > 0) ORDER BY e.LastName, e.FirstName';
+  RETURN NEXT 'clientreportaffecteditems_clients';
+  RETURN NEXT 'clientreportaffecteditems_users';
+END $$;
+
+-- frmEmailReports (005, 042): "[LoadEmailReports]" @ReportType -> the saved e-mail reports of the type.
+CREATE OR REPLACE FUNCTION LoadEmailReports(ReportType integer)
+RETURNS TABLE (ReportID integer, ReportType integer, HasSuccessful boolean, HasFailures boolean, HTML text, "User" text, JsonSuccessful text,
+  JsonFailure text, AlertID integer, Subject text, CampaignID text, CampaignIdInHeader boolean, DateCreated timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT r.ReportID, r.ReportType, COALESCE(r.HasSuccess, false), COALESCE(r.HasFailure, false), r.HTML, ''::text, r.JsonSuccessful,
+    r.JsonFailure, r.AlertID, r.Subject, r.CampaignID, COALESCE(r.CampaignIdInHeader, false), r.DateCreated
+  FROM EmailReports r WHERE r.ReportType = $1 AND NOT r.IsDeleted ORDER BY r.DateCreated DESC, r.ReportID DESC
+$$;
+
+-- frmSelectAddressLabelOptions: "EXEC LoadClientContactGroups <ClientID>, <DivisionID>" -> the contact
+-- groups of the association and the shared ones (ClientID 0).
+CREATE OR REPLACE FUNCTION LoadClientContactGroups(ClientID integer, DivisionID integer)
+RETURNS TABLE (GroupID integer, GroupName varchar, ClientID integer) LANGUAGE sql STABLE AS $$
+  SELECT g.GroupID, g.GroupName::varchar, g.ClientID FROM ContactGroups g
+  WHERE NOT g.IsDeleted AND (g.ClientID = $1 OR COALESCE(g.ClientID, 0) = 0) ORDER BY g.GroupName
+$$;
+
+-- frmSelectAccountNotesReportOptions: "[RPRT_LoadAccountNotesForReport]" (UnitAccountID, UnitID, and which
+-- notes: the home's, the account's, its violations', maintenance problems', delinquencies' and
+-- architectural items', with or without those of closed items) -> the notes with the report's columns.
+CREATE OR REPLACE FUNCTION RPRT_LoadAccountNotesForReport(UnitAccountID integer, UnitID integer, UnitNotes boolean, UnitAccountNotes boolean,
+  ViolationNotes boolean, MaintenanceNotes boolean, DelinquencyNotes boolean, ArchitecturalNotes boolean, IncludeClosedNotes boolean)
+RETURNS TABLE (NoteID integer, "Type" text, "Item" text, "Note" text, "Note Date" timestamp, NoteDate timestamp, "Author" text,
+  "Category" varchar, InternalViewOnly boolean, BoardMembersOK boolean)
+LANGUAGE sql STABLE AS $$
+  WITH items AS (
+    SELECT 3 AS RefType, u.UnitID AS RefID, 'Home'::text AS Kind, COALESCE(u.Address1, '')::text AS Item FROM Units u WHERE $3 AND u.UnitID = $2
+    UNION ALL SELECT 13, ua.UnitAccountID, 'Account', COALESCE(ua.AccountNumber, '') FROM UnitAccounts ua WHERE $4 AND ua.UnitAccountID = $1
+    UNION ALL SELECT 5, v.ViolationID, 'Violation', trim(COALESCE(v.ViolationNumber::text, '') || ' ' || COALESCE(v.Description, ''))
+      FROM Violations v WHERE $5 AND NOT v.IsDeleted AND (v.UnitAccountID = $1 OR v.UnitID = $2) AND ($9 OR v.ClosedDate IS NULL)
+    UNION ALL SELECT 6, m.ProblemID, 'Maintenance', trim(COALESCE(m.WorkOrderNumber::text, '') || ' ' || COALESCE(m.Description, ''))
+      FROM MaintenanceProblems m WHERE $6 AND NOT m.IsDeleted AND ((m.RefType = 3 AND m.RefID = $2) OR (m.RefType = 13 AND m.RefID = $1))
+    UNION ALL SELECT 47, d.DelinquencyID, 'Delinquency', COALESCE(d.Description, '')
+      FROM Delinquencies d WHERE $7 AND NOT d.IsDeleted AND d.UnitAccountID = $1 AND ($9 OR COALESCE(d.Closed, 0) = 0)
+    UNION ALL SELECT 53, a.ArchitecturalID, 'Architectural', 'Architectural request ' || a.ArchitecturalID
+      FROM ArchitecturalItems a WHERE $8 AND NOT a.IsDeleted AND a.UnitID = $2
+  )
+  SELECT n.NoteID, i.Kind, i.Item, n.Note, n.NoteDate, n.NoteDate,
+    NULLIF(trim(COALESCE(e.FirstName, '') || ' ' || COALESCE(e.LastName, '')), ''), c.CategoryName::varchar,
+    COALESCE(n.InternalViewOnly, false), COALESCE(n.BoardMembersOK, false)
+  FROM items i JOIN Notes n ON n.RefType = i.RefType AND n.RefID = i.RefID AND NOT n.IsDeleted
+  LEFT JOIN Employees e ON e.EmployeeID = n.AuthorID
+  LEFT JOIN NoteCategories c ON c.CategoryID = n.CategoryID
+  ORDER BY n.NoteDate DESC, n.NoteID DESC
+$$;

@@ -54,3 +54,6 @@ CREATE TABLE IF NOT EXISTS PrintErrorLog (
   UserID integer, MachineName varchar(255), MachineUser varchar(255),
   DateCreated timestamp DEFAULT LOCALTIMESTAMP
 );
+
+-- When an e-mail report was saved (LoadEmailReports' DateCreated).
+ALTER TABLE EmailReports ADD COLUMN IF NOT EXISTS DateCreated timestamp DEFAULT LOCALTIMESTAMP;
