@@ -402,3 +402,76 @@ LANGUAGE sql STABLE AS $$
   LEFT JOIN NoteCategories c ON c.CategoryID = n.CategoryID
   ORDER BY n.NoteDate DESC, n.NoteID DESC
 $$;
+
+-- ---------------------------------------------------------------------------------------------
+-- Report packages (061 MassReportGenerator): the groups' per-client overrides and report
+-- parameters, the portal's dynamic subfolders and the posted package.
+
+-- "EXEC [LoadAllReportGroupOverrides]" -> every client's override of a report group (what
+-- SaveReportGroupOverride stores in ReportGroupOverrides), with the group's name. plpgsql: the tables
+-- are those of the report groups' own procedures.
+CREATE OR REPLACE FUNCTION LoadAllReportGroupOverrides()
+RETURNS TABLE (ReportGroupID integer, ClientID integer, ReportGroupName varchar, CoverSheetID integer, SendEmail boolean, EmailAddresses text,
+  PostToWeb boolean, WebCategoryID integer, UseDynamicFolder boolean, DynamicFolderFormat varchar, Resale boolean, OverwriteReport boolean)
+LANGUAGE plpgsql STABLE AS $$
+BEGIN
+  RETURN QUERY SELECT o.ReportGroupID, o.ClientID, g.ReportGroupName::varchar, o.CoverSheetID, o.SendEmail, o.EmailAddresses::text,
+      o.PostToWeb, o.WebCategoryID, o.UseDynamicFolder, o.DynamicFolderFormat::varchar, o.Resale, o.OverwriteReport
+    FROM ReportGroupOverrides o LEFT JOIN ReportGroups g ON g.ReportGroupID = o.ReportGroupID
+    ORDER BY o.ClientID, o.ReportGroupID;
+END $$;
+
+-- "EXEC [LoadAllClientReportParams]" -> every client's saved report parameters (what SaveReportParam
+-- stores in ReportParams; ReportParam(row)).
+CREATE OR REPLACE FUNCTION LoadAllClientReportParams()
+RETURNS TABLE (ClientID integer, ReportID integer, ReportGroupID integer, ParamType integer, ParamValue text, ReportGroupReportsID integer)
+LANGUAGE plpgsql STABLE AS $$
+BEGIN
+  RETURN QUERY SELECT p.ClientID, p.ReportID, p.ReportGroupID, p.ParamType, p.ParamValue::text, p.ReportGroupReportsID
+    FROM ReportParams p ORDER BY p.ClientID, p.ReportGroupID, p.ReportID;
+END $$;
+
+-- "EXEC FindOrCreateWebDocumentSubFolder <ClientID>, <WebCategoryID>, '<format>', '<EndDate>', <UserID>" ->
+-- the portal folder under the category named by the format for the period ([Year], [YYYY], [YY], [Month],
+-- [MONTH], [Mon], [MON], [MM], [M] filled from the date), made (and shown to the client) when missing.
+CREATE OR REPLACE FUNCTION FindOrCreateWebDocumentSubFolder(ClientID integer, WebCategoryID integer, FolderFormat varchar, EndDate timestamp, UserID integer)
+RETURNS TABLE (CategoryID integer) LANGUAGE plpgsql AS $$
+DECLARE v_name varchar; v_id integer;
+BEGIN
+  v_name := replace(replace(replace(replace(replace(replace(replace(replace(replace(COALESCE($3, ''),
+    '[YYYY]', to_char($4, 'YYYY')), '[Year]', to_char($4, 'YYYY')), '[YY]', to_char($4, 'YY')),
+    '[Month]', trim(to_char($4, 'FMMonth'))), '[MONTH]', upper(trim(to_char($4, 'FMMonth')))),
+    '[Mon]', to_char($4, 'Mon')), '[MON]', upper(to_char($4, 'Mon'))), '[MM]', to_char($4, 'MM')), '[M]', to_char($4, 'FMMM'));
+  IF v_name = '' OR $4 IS NULL THEN RETURN QUERY SELECT 0; RETURN; END IF;
+  SELECT h.CategoryID INTO v_id FROM CaliberWebHierarchy h WHERE h.ParentID = $2 AND h.CategoryName = v_name ORDER BY h.CategoryID LIMIT 1;
+  IF v_id IS NULL THEN
+    INSERT INTO CaliberWebHierarchy (ParentID, CategoryName, CategoryType, DisplayOrder, Show, AuthType)
+      SELECT $2, v_name, COALESCE(p.CategoryType, 0), COALESCE((SELECT max(x.DisplayOrder) + 1 FROM CaliberWebHierarchy x WHERE x.ParentID = $2), 0),
+             true, COALESCE(p.AuthType, 0)
+      FROM (SELECT 1) one LEFT JOIN CaliberWebHierarchy p ON p.CategoryID = $2
+      RETURNING CaliberWebHierarchy.CategoryID INTO v_id;
+  END IF;
+  IF COALESCE($1, 0) > 0 AND NOT EXISTS (SELECT 1 FROM CaliberWebHierarchy_ClientExceptions e WHERE e.CategoryID = v_id AND e.ClientID = $1) THEN
+    INSERT INTO CaliberWebHierarchy_ClientExceptions (CategoryID, ClientID, DisplayOrder, Show, AuthType)
+      SELECT v_id, $1, h.DisplayOrder, true, h.AuthType FROM CaliberWebHierarchy h WHERE h.CategoryID = v_id;
+  END IF;
+  RETURN QUERY SELECT v_id;
+END $$;
+
+-- "EXEC SaveWebDocRecordOverwrite <DocID>, <ClientID>, <WebCategoryID>, <Resale>, '<report name>'": the
+-- package posted today under the same title in the folder is replaced by the new document; else the
+-- new document is posted.
+CREATE OR REPLACE FUNCTION SaveWebDocRecordOverwrite(DocID integer, ClientID integer, WebCategoryID integer, Resale boolean, ReportName varchar)
+RETURNS void LANGUAGE plpgsql AS $$
+DECLARE v_webdoc integer;
+BEGIN
+  SELECT w.WebDocID INTO v_webdoc FROM WebDocs w JOIN Documents d ON d.DocumentID = w.DocID
+    WHERE w.ClientID = $2 AND w.CategoryID = $3 AND NOT w.IsDeleted AND w.DocID <> $1 AND d.DocTitle = $5
+      AND d.UploadDate::date = CURRENT_DATE
+    ORDER BY w.WebDocID DESC LIMIT 1;
+  IF v_webdoc IS NULL THEN
+    INSERT INTO WebDocs (DocID, ClientID, CategoryID, IsDeleted, Resale) VALUES ($1, $2, $3, false, COALESCE($4, false));
+  ELSE
+    UPDATE WebDocs w SET DocID = $1, Resale = COALESCE($4, false) WHERE w.WebDocID = v_webdoc;
+  END IF;
+END $$;

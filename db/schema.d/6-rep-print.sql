@@ -57,3 +57,6 @@ CREATE TABLE IF NOT EXISTS PrintErrorLog (
 
 -- When an e-mail report was saved (LoadEmailReports' DateCreated).
 ALTER TABLE EmailReports ADD COLUMN IF NOT EXISTS DateCreated timestamp DEFAULT LOCALTIMESTAMP;
+
+-- Whether a report package posted to a client's portal is a resale document (SaveWebDocRecordOverwrite).
+ALTER TABLE WebDocs ADD COLUMN IF NOT EXISTS Resale boolean NOT NULL DEFAULT false;
