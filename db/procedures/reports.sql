@@ -475,3 +475,177 @@ BEGIN
     UPDATE WebDocs w SET DocID = $1, Resale = COALESCE($4, false) WHERE w.WebDocID = v_webdoc;
   END IF;
 END $$;
+
+-- ---------------------------------------------------------------------------------------------
+-- Printed documents (074 PrintEngine): each letter's print information (its columns are the
+-- templates' field codes by name), the recipients of homeowner letters, templates, field codes,
+-- custom field types and pictures.
+
+-- The recipients of a homeowner account's letters: its current contacts, each with the mailing address
+-- (the contact's own, else the home's), phones, portal login and delivery (1 mail when letters are
+-- sent, + 2 e-mail when e-mail is allowed and on file).
+CREATE OR REPLACE FUNCTION rprt_letter_recipients(UnitAccountID integer)
+RETURNS TABLE (ContactID integer, UnitAccountID integer, Recipient varchar, FirstName1 varchar, LastName1 varchar, InCareOf varchar,
+  MailingUnitNumber varchar, MailingAddress1 varchar, MailingAddress2 varchar, MailingCity varchar, MailingState varchar, MailingZip varchar,
+  MailingCountry varchar, RecipientEmail varchar, RecipientHomePhone varchar, RecipientCellPhone varchar, RecipientWorkPhone varchar,
+  RecipientOtherPhone varchar, RecipientIsRenter boolean, Username varchar, Password varchar, IsOwner boolean, DeliveryMethod integer)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ContactID, l.UnitAccountID,
+    COALESCE(NULLIF(c.DisplayName, ''), NULLIF(trim(COALESCE(c.FirstName1, '') || ' ' || COALESCE(c.LastName1, '')), ''), c.Entity,
+             trim(COALESCE(c.FirstName, '') || ' ' || COALESCE(c.LastName, '')))::varchar,
+    COALESCE(c.FirstName1, c.FirstName)::varchar, COALESCE(c.LastName1, c.LastName)::varchar, c.InCareOf::varchar,
+    (CASE WHEN a.own THEN c.UnitNumber ELSE u.UnitNumber END)::varchar, (CASE WHEN a.own THEN c.Address1 ELSE u.Address1 END)::varchar,
+    (CASE WHEN a.own THEN c.Address2 ELSE u.Address2 END)::varchar, (CASE WHEN a.own THEN c.City ELSE u.City END)::varchar,
+    (CASE WHEN a.own THEN c.State ELSE u.State END)::varchar, (CASE WHEN a.own THEN c.ZipCode ELSE u.ZipCode END)::varchar,
+    (CASE WHEN a.own THEN c.Country ELSE u.Country END)::varchar,
+    e.Email::varchar, p.Home::varchar, p.Mobile::varchar, p.Work::varchar, p.Other::varchar,
+    COALESCE(l.IsRenter, c.Renter, false), c.Username1::varchar, c.Password1::varchar, COALESCE(l.IsOwner, true),
+    (CASE WHEN COALESCE(c.SendLetter, true) THEN 1 ELSE 0 END) + (CASE WHEN COALESCE(c.OK2Email, false) AND COALESCE(e.Email, '') <> '' THEN 2 ELSE 0 END)
+  FROM LinkContactToUnitAccount l
+  JOIN Contacts c ON c.ContactID = l.ContactID AND NOT c.IsDeleted
+  JOIN UnitAccounts ua ON ua.UnitAccountID = l.UnitAccountID
+  LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  CROSS JOIN LATERAL (SELECT NOT COALESCE(c.SameAsUnit, false) AND COALESCE(c.Address1, '') <> '' AS own) a
+  LEFT JOIN LATERAL (SELECT COALESCE(NULLIF(c.Email1, ''), NULLIF(c.Email, ''),
+      (SELECT x.Email FROM Emails x WHERE x.RefType = 24 AND x.RefID = c.ContactID AND NOT x.IsDeleted ORDER BY x.IsPrimary DESC NULLS LAST, x.EmailID LIMIT 1)) AS Email) e ON true
+  LEFT JOIN LATERAL (SELECT
+      max(CASE WHEN t.PhoneType = 'Home' THEN COALESCE(ph.AreaCode || '-', '') || ph.Number END) AS Home,
+      max(CASE WHEN t.PhoneType = 'Mobile' THEN COALESCE(ph.AreaCode || '-', '') || ph.Number END) AS Mobile,
+      max(CASE WHEN t.PhoneType = 'Work' THEN COALESCE(ph.AreaCode || '-', '') || ph.Number END) AS Work,
+      max(CASE WHEN COALESCE(t.PhoneType, '') NOT IN ('Home', 'Mobile', 'Work') THEN COALESCE(ph.AreaCode || '-', '') || ph.Number END) AS Other
+    FROM Phones ph LEFT JOIN PhoneTypes t ON t.PhoneTypeID = ph.PhoneTypeID
+    WHERE ph.RefType = 24 AND ph.RefID = c.ContactID AND NOT ph.IsDeleted) p ON true
+  WHERE l.UnitAccountID = $1 AND NOT COALESCE(l.IsDeleted, false)
+  ORDER BY COALESCE(l.IsPrimary, false) DESC, COALESCE(l.IsOwner, true) DESC, c.ContactID
+$$;
+
+-- "EXEC GetViolationLetterRecipients <UnitAccountID>" -> the account's letter recipients.
+CREATE OR REPLACE FUNCTION GetViolationLetterRecipients(UnitAccountID integer)
+RETURNS TABLE (ContactID integer, UnitAccountID integer, Recipient varchar, FirstName1 varchar, LastName1 varchar, InCareOf varchar,
+  MailingUnitNumber varchar, MailingAddress1 varchar, MailingAddress2 varchar, MailingCity varchar, MailingState varchar, MailingZip varchar,
+  MailingCountry varchar, RecipientEmail varchar, RecipientHomePhone varchar, RecipientCellPhone varchar, RecipientWorkPhone varchar,
+  RecipientOtherPhone varchar, RecipientIsRenter boolean, Username varchar, Password varchar, IsOwner boolean, DeliveryMethod integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rprt_letter_recipients($1) $$;
+
+-- "EXEC GetArchitecturalLetterRecipients <UnitAccountID>" -> the account's letter recipients.
+CREATE OR REPLACE FUNCTION GetArchitecturalLetterRecipients(UnitAccountID integer)
+RETURNS TABLE (ContactID integer, UnitAccountID integer, Recipient varchar, FirstName1 varchar, LastName1 varchar, InCareOf varchar,
+  MailingUnitNumber varchar, MailingAddress1 varchar, MailingAddress2 varchar, MailingCity varchar, MailingState varchar, MailingZip varchar,
+  MailingCountry varchar, RecipientEmail varchar, RecipientHomePhone varchar, RecipientCellPhone varchar, RecipientWorkPhone varchar,
+  RecipientOtherPhone varchar, RecipientIsRenter boolean, Username varchar, Password varchar, IsOwner boolean, DeliveryMethod integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rprt_letter_recipients($1) $$;
+
+-- "EXEC GetDelinquencyLetterRecipients <UnitAccountID>" -> the account's letter recipients.
+CREATE OR REPLACE FUNCTION GetDelinquencyLetterRecipients(UnitAccountID integer)
+RETURNS TABLE (ContactID integer, UnitAccountID integer, Recipient varchar, FirstName1 varchar, LastName1 varchar, InCareOf varchar,
+  MailingUnitNumber varchar, MailingAddress1 varchar, MailingAddress2 varchar, MailingCity varchar, MailingState varchar, MailingZip varchar,
+  MailingCountry varchar, RecipientEmail varchar, RecipientHomePhone varchar, RecipientCellPhone varchar, RecipientWorkPhone varchar,
+  RecipientOtherPhone varchar, RecipientIsRenter boolean, Username varchar, Password varchar, IsOwner boolean, DeliveryMethod integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rprt_letter_recipients($1) $$;
+
+-- The association, homeowner account and home fields every homeowner letter can merge (an account's
+-- first recipient as its owner).
+CREATE OR REPLACE FUNCTION rprt_account_print_info(UnitAccountID integer, AsOf timestamp, TAcctID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, ClientLegalName varchar, ClientCode varchar, ClientAddress1 varchar, ClientAddress2 varchar,
+  ClientCity varchar, ClientState varchar, ClientZip varchar, ClientPhone varchar, ManagerName text, ManagerEmail varchar, ManagerPhone varchar,
+  MgmtCoName varchar, UnitAccountID integer, AccountNumber varchar, CouponAccountNum text, UnitID integer, LotNumber integer, UnitNumber varchar,
+  UnitAddress1 varchar, UnitAddress2 varchar, UnitCity varchar, UnitState varchar, UnitZip varchar, ParcelNumber varchar, OwnerName varchar,
+  FirstName1 varchar, LastName1 varchar, InCareOf varchar, MailingUnitNumber varchar, MailingAddress1 varchar, MailingAddress2 varchar,
+  MailingCity varchar, MailingState varchar, MailingZip varchar, MailingCountry varchar, TotalAmountDue numeric, CurrentDate date)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName::varchar, COALESCE(NULLIF(c.LegalName, ''), c.ClientName)::varchar, c.ClientCode::varchar,
+    c.OfficialAddress1::varchar, c.OfficialAddress2::varchar, c.OfficialCity::varchar, c.OfficialState::varchar, c.OfficialZip::varchar,
+    c.OfficialPhone::varchar, NULLIF(trim(COALESCE(m.FirstName, '') || ' ' || COALESCE(m.LastName, '')), ''), m.Email::varchar, m.Phone::varchar,
+    (SELECT s.Name FROM MgmtCoSettings s ORDER BY s.MgmtCoID LIMIT 1)::varchar,
+    ua.UnitAccountID, ua.AccountNumber::varchar, regexp_replace(COALESCE(ua.AccountNumber, ''), '\D', '', 'g'), u.UnitID, u.LotNumber,
+    u.UnitNumber::varchar, u.Address1::varchar, u.Address2::varchar, u.City::varchar, u.State::varchar, u.ZipCode::varchar, u.ParcelNumber::varchar,
+    r.Recipient, r.FirstName1, r.LastName1, r.InCareOf, r.MailingUnitNumber, r.MailingAddress1, r.MailingAddress2, r.MailingCity, r.MailingState,
+    r.MailingZip, r.MailingCountry, ua_balance(ua.UnitAccountID, $2, NULLIF($3, 0)), CURRENT_DATE
+  FROM UnitAccounts ua
+  JOIN Clients c ON c.ClientID = ua.ClientID
+  LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  LEFT JOIN Employees m ON m.EmployeeID = c.ManagerID
+  LEFT JOIN LATERAL (SELECT * FROM rprt_letter_recipients(ua.UnitAccountID) x LIMIT 1) r ON true
+  WHERE ua.UnitAccountID = $1
+$$;
+
+-- Violation letters: "EXEC GetViolationPrintInfo <ViolationID>, <ActionID>" -> the violation with its
+-- association, account, home, owner and the letter's action.
+CREATE OR REPLACE FUNCTION GetViolationPrintInfo(ViolationID integer, ActionID integer)
+RETURNS TABLE (ViolationID integer, ViolationNumber integer, ViolationDate timestamp, ViolationDescription text, RequiredAction text,
+  ViolationCategory varchar, ViolationItem varchar, ViolationStatus integer, LocX integer, LocY integer, ActionDate timestamp, Action text,
+  ClientID integer, ClientName varchar, ClientLegalName varchar, ClientCode varchar, ManagerName text, ManagerEmail varchar, MgmtCoName varchar,
+  UnitAccountID integer, AccountNumber varchar, UnitID integer, LotNumber integer, UnitNumber varchar, UnitAddress1 varchar, UnitAddress2 varchar,
+  UnitCity varchar, UnitState varchar, UnitZip varchar, OwnerName varchar, MailingAddress1 varchar, MailingAddress2 varchar, MailingCity varchar,
+  MailingState varchar, MailingZip varchar, TotalAmountDue numeric, CurrentDate date)
+LANGUAGE sql STABLE AS $$
+  SELECT v.ViolationID, v.ViolationNumber::integer, v.ViolationDate::timestamp, v.Description::text, COALESCE(v.RequiredAction, k.RequiredAction)::text,
+    kc.CategoryName::varchar, k.ItemName::varchar, v.Status::integer, v.LocX::integer, v.LocY::integer, a.ActionDate::timestamp, a.Action::text,
+    p.ClientID, p.ClientName, p.ClientLegalName, p.ClientCode, p.ManagerName, p.ManagerEmail, p.MgmtCoName,
+    COALESCE(p.UnitAccountID, v.UnitAccountID), p.AccountNumber, COALESCE(v.UnitID, p.UnitID), p.LotNumber, p.UnitNumber, p.UnitAddress1,
+    p.UnitAddress2, p.UnitCity, p.UnitState, p.UnitZip, p.OwnerName, p.MailingAddress1, p.MailingAddress2, p.MailingCity, p.MailingState,
+    p.MailingZip, p.TotalAmountDue, CURRENT_DATE
+  FROM Violations v
+  LEFT JOIN KBItems k ON k.KBItemID = v.KBItemID
+  LEFT JOIN KBCategories kc ON kc.KBCatID = COALESCE(v.KBCatID, k.KBCatID)
+  LEFT JOIN ViolationActions a ON a.VActionID = $2 AND a.ViolationID = v.ViolationID
+  LEFT JOIN LATERAL (SELECT * FROM rprt_account_print_info(COALESCE(v.UnitAccountID,
+      (SELECT x.UnitAccountID FROM UnitAccounts x WHERE x.UnitID = v.UnitID AND NOT x.IsDeleted ORDER BY x.IsCurrent DESC, x.UnitAccountID DESC LIMIT 1)),
+      NULL, NULL)) p ON true
+  WHERE v.ViolationID = $1 AND NOT v.IsDeleted
+$$;
+
+-- Architectural letters: "EXEC GetArchitecturalPrintInfo <ArchitecturalID>" -> the request with its home's
+-- current account and the letter fields of that account.
+CREATE OR REPLACE FUNCTION GetArchitecturalPrintInfo(ArchitecturalID integer)
+RETURNS TABLE (ArchitecturalID integer, ArchitecturalNumber integer, ClientID integer, ClientName varchar, ClientLegalName varchar, ClientCode varchar,
+  ManagerName text, ManagerEmail varchar, MgmtCoName varchar, UnitAccountID integer, AccountNumber varchar, UnitID integer, LotNumber integer,
+  UnitNumber varchar, UnitAddress1 varchar, UnitAddress2 varchar, UnitCity varchar, UnitState varchar, UnitZip varchar, OwnerName varchar,
+  MailingAddress1 varchar, MailingAddress2 varchar, MailingCity varchar, MailingState varchar, MailingZip varchar, TotalAmountDue numeric,
+  CurrentDate date)
+LANGUAGE sql STABLE AS $$
+  SELECT ai.ArchitecturalID, ai.ArchitecturalID, COALESCE(p.ClientID, ai.ClientID), p.ClientName, p.ClientLegalName, p.ClientCode, p.ManagerName,
+    p.ManagerEmail, p.MgmtCoName, p.UnitAccountID, p.AccountNumber, ai.UnitID, p.LotNumber, p.UnitNumber, p.UnitAddress1, p.UnitAddress2,
+    p.UnitCity, p.UnitState, p.UnitZip, p.OwnerName, p.MailingAddress1, p.MailingAddress2, p.MailingCity, p.MailingState, p.MailingZip,
+    p.TotalAmountDue, CURRENT_DATE
+  FROM ArchitecturalItems ai
+  LEFT JOIN LATERAL (SELECT * FROM rprt_account_print_info(
+      (SELECT x.UnitAccountID FROM UnitAccounts x WHERE x.UnitID = ai.UnitID AND NOT x.IsDeleted ORDER BY x.IsCurrent DESC, x.UnitAccountID DESC LIMIT 1),
+      NULL, NULL)) p ON true
+  WHERE ai.ArchitecturalID = $1 AND NOT ai.IsDeleted
+$$;
+
+-- Delinquency letters: "EXEC GetDelinquencyPrintInfo <DelinquencyID>, <ActionID>, '<AsOfDate>', <TAcctID>" ->
+-- the delinquency with its account's letter fields and the amount due as of the date (in the
+-- transaction account, when given).
+CREATE OR REPLACE FUNCTION GetDelinquencyPrintInfo(DelinquencyID integer, ActionID integer, AsOfDate timestamp, TAcctID integer)
+RETURNS TABLE (DelinquencyID integer, DelinquencyDate timestamp, DelinquencyDescription text, StageID integer, ActionDate timestamp, Action text,
+  FeeAmount numeric, ClientID integer, ClientName varchar, ClientLegalName varchar, ClientCode varchar, ManagerName text, ManagerEmail varchar,
+  MgmtCoName varchar, UnitAccountID integer, AccountNumber varchar, CouponAccountNum text, UnitID integer, LotNumber integer, UnitNumber varchar,
+  UnitAddress1 varchar, UnitAddress2 varchar, UnitCity varchar, UnitState varchar, UnitZip varchar, OwnerName varchar, FirstName1 varchar,
+  LastName1 varchar, InCareOf varchar, MailingUnitNumber varchar, MailingAddress1 varchar, MailingAddress2 varchar, MailingCity varchar,
+  MailingState varchar, MailingZip varchar, MailingCountry varchar, TotalAmountDue numeric, AsOfDate timestamp, CurrentDate date)
+LANGUAGE sql STABLE AS $$
+  SELECT d.DelinquencyID, d.DelinquencyDate::timestamp, d.Description::text, d.StageID, a.ActionDate::timestamp, a.Action::text,
+    COALESCE(a.FeeAmount, d.FeeAmount)::numeric, p.ClientID, p.ClientName, p.ClientLegalName, p.ClientCode, p.ManagerName, p.ManagerEmail,
+    p.MgmtCoName, p.UnitAccountID, p.AccountNumber, p.CouponAccountNum, p.UnitID, p.LotNumber, p.UnitNumber, p.UnitAddress1, p.UnitAddress2,
+    p.UnitCity, p.UnitState, p.UnitZip, p.OwnerName, p.FirstName1, p.LastName1, p.InCareOf, p.MailingUnitNumber, p.MailingAddress1,
+    p.MailingAddress2, p.MailingCity, p.MailingState, p.MailingZip, p.MailingCountry, p.TotalAmountDue, $3, CURRENT_DATE
+  FROM Delinquencies d
+  LEFT JOIN DelinquencyActions a ON a.DelinquencyActionID = $2 AND a.DelinquencyID = d.DelinquencyID
+  CROSS JOIN LATERAL rprt_account_print_info(d.UnitAccountID, $3, NULLIF($4, 0)) p
+  WHERE d.DelinquencyID = $1 AND NOT d.IsDeleted
+$$;
+
+-- Delinquency letters: "Exec [GetDelinquencyPCSummary] <UnitAccountID>, <TAcctID>, '<AsOfDate>'" -> the
+-- account's open balance by posting code as of the date, with its oldest open charge's date.
+CREATE OR REPLACE FUNCTION GetDelinquencyPCSummary(UnitAccountID integer, TAcctID integer, AsOfDate timestamp)
+RETURNS TABLE (PostingCodeID integer, PostingCode varchar, Balance numeric, StartDate timestamp)
+LANGUAGE sql AS $$
+  SELECT o.PostingCodeID, o.PostingCode, sum(o.Balance)::numeric, min(o.PostingDate)
+  FROM payments_open_charges(NULL, $1, NULL, $3) o
+  WHERE COALESCE($2, 0) = 0 OR o.TAcctID = $2
+  GROUP BY o.PostingCodeID, o.PostingCode
+  HAVING sum(o.Balance) <> 0
+  ORDER BY min(o.PostingDate), o.PostingCode
+$$;

@@ -60,3 +60,31 @@ ALTER TABLE EmailReports ADD COLUMN IF NOT EXISTS DateCreated timestamp DEFAULT 
 
 -- Whether a report package posted to a client's portal is a resale document (SaveWebDocRecordOverwrite).
 ALTER TABLE WebDocs ADD COLUMN IF NOT EXISTS Resale boolean NOT NULL DEFAULT false;
+
+-- A template's document and its record stamps (Template.GetRTFFromDatabase reads DocBLOB; Template(row)
+-- reads the stamps LoadTemplate returns).
+ALTER TABLE Templates ADD COLUMN IF NOT EXISTS DocBLOB bytea;
+ALTER TABLE Templates ADD COLUMN IF NOT EXISTS CreatedBy integer;
+ALTER TABLE Templates ADD COLUMN IF NOT EXISTS DateCreated timestamp DEFAULT LOCALTIMESTAMP;
+ALTER TABLE Templates ADD COLUMN IF NOT EXISTS LastModified timestamp;
+ALTER TABLE Templates ADD COLUMN IF NOT EXISTS ModifiedBy integer;
+
+-- The field code catalog as the print engine reads it (FieldCode(row) from LoadAllFieldCodes; the
+-- template editor's DemoData and DemoImage): which letters a code serves, whether it is an image,
+-- its sample value and where its value comes from.
+ALTER TABLE FieldCodes ADD COLUMN IF NOT EXISTS Violation boolean NOT NULL DEFAULT false;
+ALTER TABLE FieldCodes ADD COLUMN IF NOT EXISTS WorkOrder boolean NOT NULL DEFAULT false;
+ALTER TABLE FieldCodes ADD COLUMN IF NOT EXISTS Delinquency boolean NOT NULL DEFAULT false;
+ALTER TABLE FieldCodes ADD COLUMN IF NOT EXISTS Miscellaneous boolean NOT NULL DEFAULT false;
+ALTER TABLE FieldCodes ADD COLUMN IF NOT EXISTS Architectural boolean NOT NULL DEFAULT false;
+ALTER TABLE FieldCodes ADD COLUMN IF NOT EXISTS MaintenanceCompany boolean NOT NULL DEFAULT false;
+ALTER TABLE FieldCodes ADD COLUMN IF NOT EXISTS EscrowDocs boolean NOT NULL DEFAULT false;
+ALTER TABLE FieldCodes ADD COLUMN IF NOT EXISTS ReportCoverSheet boolean NOT NULL DEFAULT false;
+ALTER TABLE FieldCodes ADD COLUMN IF NOT EXISTS Email boolean NOT NULL DEFAULT false;
+ALTER TABLE FieldCodes ADD COLUMN IF NOT EXISTS IsImage boolean NOT NULL DEFAULT false;
+ALTER TABLE FieldCodes ADD COLUMN IF NOT EXISTS DemoData text;
+ALTER TABLE FieldCodes ADD COLUMN IF NOT EXISTS DemoImage bytea;
+ALTER TABLE FieldCodes ADD COLUMN IF NOT EXISTS Source text;
+ALTER TABLE FieldCodes ADD COLUMN IF NOT EXISTS SourceCC text;
+ALTER TABLE FieldCodes ADD COLUMN IF NOT EXISTS SourceVendor text;
+ALTER TABLE FieldCodes ADD COLUMN IF NOT EXISTS ColumnName varchar(100);
