@@ -572,14 +572,14 @@ $$;
 -- Violation letters: "EXEC GetViolationPrintInfo <ViolationID>, <ActionID>" -> the violation with its
 -- association, account, home, owner and the letter's action.
 CREATE OR REPLACE FUNCTION GetViolationPrintInfo(ViolationID integer, ActionID integer)
-RETURNS TABLE (ViolationID integer, ViolationNumber integer, ViolationDate timestamp, ViolationDescription text, RequiredAction text,
+RETURNS TABLE (ViolationID integer, ViolationNumber varchar, ViolationDate timestamp, ViolationDescription text, RequiredAction text,
   ViolationCategory varchar, ViolationItem varchar, ViolationStatus integer, LocX integer, LocY integer, ActionDate timestamp, Action text,
   ClientID integer, ClientName varchar, ClientLegalName varchar, ClientCode varchar, ManagerName text, ManagerEmail varchar, MgmtCoName varchar,
   UnitAccountID integer, AccountNumber varchar, UnitID integer, LotNumber integer, UnitNumber varchar, UnitAddress1 varchar, UnitAddress2 varchar,
   UnitCity varchar, UnitState varchar, UnitZip varchar, OwnerName varchar, MailingAddress1 varchar, MailingAddress2 varchar, MailingCity varchar,
   MailingState varchar, MailingZip varchar, TotalAmountDue numeric, CurrentDate date)
 LANGUAGE sql STABLE AS $$
-  SELECT v.ViolationID, v.ViolationNumber::integer, v.ViolationDate::timestamp, v.Description::text, COALESCE(v.RequiredAction, k.RequiredAction)::text,
+  SELECT v.ViolationID, v.ViolationNumber::varchar, v.ViolationDate::timestamp, v.Description::text, COALESCE(v.RequiredAction, k.RequiredAction)::text,
     kc.CategoryName::varchar, k.ItemName::varchar, v.Status::integer, v.LocX::integer, v.LocY::integer, a.ActionDate::timestamp, a.Action::text,
     p.ClientID, p.ClientName, p.ClientLegalName, p.ClientCode, p.ManagerName, p.ManagerEmail, p.MgmtCoName,
     COALESCE(p.UnitAccountID, v.UnitAccountID), p.AccountNumber, COALESCE(v.UnitID, p.UnitID), p.LotNumber, p.UnitNumber, p.UnitAddress1,
@@ -648,4 +648,184 @@ LANGUAGE sql AS $$
   GROUP BY o.PostingCodeID, o.PostingCode
   HAVING sum(o.Balance) <> 0
   ORDER BY min(o.PostingDate), o.PostingCode
+$$;
+
+-- Work orders: "EXEC GetMaintenancePrintInfo <ProblemID>" -> the maintenance problem with its vendor
+-- (the work order's recipient, by mail) and association.
+CREATE OR REPLACE FUNCTION GetMaintenancePrintInfo(ProblemID integer)
+RETURNS TABLE (ProblemID integer, WorkOrderNumber varchar, ProblemDate timestamp, ProblemDescription text, JobLocation varchar, DeadlineDate timestamp,
+  Estimate numeric, RefType integer, RefID integer, LocX integer, LocY integer, VendorID integer, Vendor varchar, VendorCode varchar,
+  VendorAddress1 varchar, VendorAddress2 varchar, VendorCity varchar, VendorState varchar, VendorZip varchar, VendorCountry varchar,
+  VendorEmail varchar, VendorPhone varchar, DeliveryMethod integer, ClientID integer, ClientName varchar, ClientLegalName varchar, ClientCode varchar,
+  ManagerName text, ManagerEmail varchar, UnitAddress1 varchar, UnitAddress2 varchar, UnitCity varchar, UnitState varchar, UnitZip varchar,
+  CurrentDate date)
+LANGUAGE sql STABLE AS $$
+  SELECT m.ProblemID, m.WorkOrderNumber::varchar, m.ProblemDate, m.Description, m.JobLocation::varchar, m.DeadlineDate, m.Estimate, m.RefType, m.RefID,
+    m.LocX, m.LocY, m.VendorID, COALESCE(NULLIF(v.CompanyName, ''), v.VendorName)::varchar, v.VendorCode::varchar, COALESCE(v.RemitAddress1, v.Address1)::varchar,
+    COALESCE(v.RemitAddress2, v.Address2)::varchar, COALESCE(v.RemitCity, v.City)::varchar, COALESCE(v.RemitState, v.State)::varchar,
+    COALESCE(v.RemitZip, v.Zip)::varchar, COALESCE(v.RemitCountry, v.Country)::varchar, v.Email::varchar, v.Phone::varchar,
+    CASE WHEN v.VendorID IS NULL THEN 0 ELSE 1 END,
+    c.ClientID, c.ClientName::varchar, COALESCE(NULLIF(c.LegalName, ''), c.ClientName)::varchar, c.ClientCode::varchar,
+    NULLIF(trim(COALESCE(e.FirstName, '') || ' ' || COALESCE(e.LastName, '')), ''), e.Email::varchar,
+    u.Address1::varchar, u.Address2::varchar, u.City::varchar, u.State::varchar, u.ZipCode::varchar, CURRENT_DATE
+  FROM MaintenanceProblems m
+  LEFT JOIN Vendors v ON v.VendorID = m.VendorID
+  LEFT JOIN Clients c ON c.ClientID = m.ClientID
+  LEFT JOIN Employees e ON e.EmployeeID = c.ManagerID
+  LEFT JOIN Units u ON m.RefType = 3 AND u.UnitID = m.RefID
+  WHERE m.ProblemID = $1 AND NOT m.IsDeleted
+$$;
+
+-- Maintenance company invoices: "EXEC [GetMaintenanceCompanyPrintInfo] <MCInvoiceID>" -> the invoice with
+-- its problem's vendor and the owner it is billed to (the home's owner when the problem is on a home,
+-- else the association at its billing address).
+CREATE OR REPLACE FUNCTION GetMaintenanceCompanyPrintInfo(MCInvoiceID integer)
+RETURNS TABLE (MCInvoiceID integer, InvoiceNumber varchar, InvoiceDate timestamp, DueDate timestamp, InvoiceDescription text, ProblemID integer,
+  WorkOrderNumber varchar, VendorID integer, Vendor varchar, RefType integer, RefID integer, LocX integer, LocY integer, OwnerID integer,
+  OwnerName varchar, OwnerAddressLine1 varchar, OwnerAddressLine2 varchar, OwnerCity varchar, OwnerState varchar, OwnerZipCode varchar,
+  OwnerCountry varchar, OwnerEmail varchar, DeliveryMethod integer, ClientID integer, ClientName varchar, ClientCode varchar, CurrentDate date)
+LANGUAGE sql STABLE AS $$
+  SELECT i.MCInvoiceID, i.InvoiceNumber::varchar, i.InvoiceDate::timestamp, i.DueDate::timestamp, i.Description::text, i.ProblemID,
+    m.WorkOrderNumber::varchar, m.VendorID, COALESCE(NULLIF(v.CompanyName, ''), v.VendorName)::varchar, m.RefType, m.RefID, m.LocX, m.LocY,
+    COALESCE(r.ContactID, c.ClientID), COALESCE(r.Recipient, c.ClientName)::varchar,
+    CASE WHEN r.ContactID IS NULL THEN c.BillingAddress1 ELSE r.MailingAddress1 END::varchar,
+    CASE WHEN r.ContactID IS NULL THEN c.BillingAddress2 ELSE r.MailingAddress2 END::varchar,
+    CASE WHEN r.ContactID IS NULL THEN c.BillingCity ELSE r.MailingCity END::varchar,
+    CASE WHEN r.ContactID IS NULL THEN c.BillingState ELSE r.MailingState END::varchar,
+    CASE WHEN r.ContactID IS NULL THEN c.BillingZip ELSE r.MailingZip END::varchar,
+    CASE WHEN r.ContactID IS NULL THEN c.BillingCountry ELSE r.MailingCountry END::varchar,
+    r.RecipientEmail, 1, c.ClientID, c.ClientName::varchar, c.ClientCode::varchar, CURRENT_DATE
+  FROM MaintenanceCompanyInvoices i
+  LEFT JOIN MaintenanceProblems m ON m.ProblemID = i.ProblemID
+  LEFT JOIN Vendors v ON v.VendorID = m.VendorID
+  LEFT JOIN Clients c ON c.ClientID = COALESCE(i.ClientID, m.ClientID)
+  LEFT JOIN LATERAL (SELECT x.* FROM UnitAccounts ua, rprt_letter_recipients(ua.UnitAccountID) x
+                     WHERE m.RefType = 3 AND ua.UnitID = m.RefID AND NOT ua.IsDeleted
+                     ORDER BY ua.IsCurrent DESC, ua.UnitAccountID DESC LIMIT 1) r ON true
+  WHERE i.MCInvoiceID = $1 AND NOT i.IsDeleted
+$$;
+
+-- Escrow documents: "EXEC GetEscrowDocsPrintInfoFromUnitAccountID <UnitAccountID>, '<ClosingDate>'" -> the
+-- account's letter fields with its amount due at closing, its regular assessments, open violations and
+-- insurance (each a '|' list) and the home's working capital.
+CREATE OR REPLACE FUNCTION GetEscrowDocsPrintInfoFromUnitAccountID(UnitAccountID integer, ClosingDate timestamp)
+RETURNS TABLE (ClientID integer, ClientName varchar, ClientLegalName varchar, ClientCode varchar, ManagerName text, ManagerEmail varchar,
+  MgmtCoName varchar, UnitAccountID integer, AccountNumber varchar, UnitID integer, LotNumber integer, UnitNumber varchar, UnitAddress1 varchar,
+  UnitAddress2 varchar, UnitCity varchar, UnitState varchar, UnitZip varchar, ParcelNumber varchar, OwnerName varchar, MailingAddress1 varchar,
+  MailingAddress2 varchar, MailingCity varchar, MailingState varchar, MailingZip varchar, TotalAmountDue numeric, ClosingDate timestamp,
+  LocX integer, LocY integer, RegAssmtName text, RegAssmtAmount text, RegAssmtFreq text, ViolationDate text, ViolationNumber text,
+  ViolationCategory text, ViolationItem text, InsCompanyName text, InsContact text, InsContactPhone text, InsType text,
+  WCBalance numeric, WCRequired numeric, WCDiff numeric, CurrentDate date)
+LANGUAGE sql STABLE AS $$
+  SELECT p.ClientID, p.ClientName, p.ClientLegalName, p.ClientCode, p.ManagerName, p.ManagerEmail, p.MgmtCoName, p.UnitAccountID, p.AccountNumber,
+    p.UnitID, p.LotNumber, p.UnitNumber, p.UnitAddress1, p.UnitAddress2, p.UnitCity, p.UnitState, p.UnitZip, p.ParcelNumber, p.OwnerName,
+    p.MailingAddress1, p.MailingAddress2, p.MailingCity, p.MailingState, p.MailingZip, p.TotalAmountDue, $2, NULL::integer, NULL::integer,
+    ra.Names, ra.Amounts, ra.Freqs, vi.Dates, vi.Numbers, vi.Cats, vi.Items, ins.Companies, ins.Contacts, ins.Phones, ins.Types,
+    COALESCE(u.WorkingCapitalBalance, 0)::numeric, COALESCE(u.RequiredWorkingCapital, 0)::numeric,
+    (COALESCE(u.RequiredWorkingCapital, 0) - COALESCE(u.WorkingCapitalBalance, 0))::numeric, CURRENT_DATE
+  FROM rprt_account_print_info($1, $2 + interval '1 day', NULL) p
+  LEFT JOIN Units u ON u.UnitID = p.UnitID
+  LEFT JOIN LATERAL (SELECT string_agg(COALESCE(b.Name, b.Description, ''), '|' ORDER BY b.BillingRecordID) AS Names,
+      string_agg(to_char(COALESCE(b.Amount, 0), 'FM999999990.00'), '|' ORDER BY b.BillingRecordID) AS Amounts,
+      string_agg(COALESCE(b.Frequency::text, ''), '|' ORDER BY b.BillingRecordID) AS Freqs
+    FROM BillingRecords b WHERE NOT b.IsDeleted AND b.RegularAssessment AND b.ClientID = p.ClientID
+      AND (COALESCE(b.UnitAccountID, 0) = 0 OR b.UnitAccountID = p.UnitAccountID)
+      AND (b.EndDate IS NULL OR b.EndDate >= COALESCE($2, LOCALTIMESTAMP))) ra ON true
+  LEFT JOIN LATERAL (SELECT string_agg(COALESCE(to_char(v.ViolationDate, 'MM/DD/YYYY'), ''), '|' ORDER BY v.ViolationDate) AS Dates,
+      string_agg(COALESCE(v.ViolationNumber::text, ''), '|' ORDER BY v.ViolationDate) AS Numbers,
+      string_agg(COALESCE(kc.CategoryName, ''), '|' ORDER BY v.ViolationDate) AS Cats,
+      string_agg(COALESCE(k.ItemName, v.Description, ''), '|' ORDER BY v.ViolationDate) AS Items
+    FROM Violations v LEFT JOIN KBItems k ON k.KBItemID = v.KBItemID LEFT JOIN KBCategories kc ON kc.KBCatID = COALESCE(v.KBCatID, k.KBCatID)
+    WHERE NOT v.IsDeleted AND v.ClosedDate IS NULL AND (v.UnitAccountID = p.UnitAccountID OR v.UnitID = p.UnitID)) vi ON true
+  LEFT JOIN LATERAL (SELECT string_agg(COALESCE(i.InsuranceCompany, ''), '|' ORDER BY i.InsuranceID) AS Companies,
+      string_agg(COALESCE(i.AgentName, ''), '|' ORDER BY i.InsuranceID) AS Contacts,
+      string_agg(COALESCE(i.Phone, ''), '|' ORDER BY i.InsuranceID) AS Phones,
+      string_agg(COALESCE(t.InsuranceType, ''), '|' ORDER BY i.InsuranceID) AS Types
+    FROM Insurance i LEFT JOIN InsuranceTypes t ON t.InsuranceTypeID = i.InsuranceTypeID
+    WHERE NOT i.IsDeleted AND ((i.RefType = 1 AND i.RefID = p.ClientID) OR (i.RefType = 3 AND i.RefID = p.UnitID) OR (i.RefType = 13 AND i.RefID = p.UnitAccountID))
+      AND (i.ExpirationDate IS NULL OR i.ExpirationDate >= COALESCE($2, LOCALTIMESTAMP))) ins ON true
+$$;
+
+-- Report cover sheets: "EXEC [GetCoverSheetPrintInfo] <ClientID>" -> the association's cover sheet fields.
+CREATE OR REPLACE FUNCTION GetCoverSheetPrintInfo(ClientID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, ClientLegalName varchar, ClientCode varchar, ClientAddress1 varchar, ClientAddress2 varchar,
+  ClientCity varchar, ClientState varchar, ClientZip varchar, ClientPhone varchar, ManagerName text, ManagerEmail varchar, ManagerPhone varchar,
+  MgmtCoName varchar, MgmtCoAddress1 varchar, MgmtCoAddress2 varchar, MgmtCoCity varchar, MgmtCoState varchar, MgmtCoZip varchar,
+  MgmtCoPhone varchar, CurrentDate date)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName::varchar, COALESCE(NULLIF(c.LegalName, ''), c.ClientName)::varchar, c.ClientCode::varchar,
+    c.OfficialAddress1::varchar, c.OfficialAddress2::varchar, c.OfficialCity::varchar, c.OfficialState::varchar, c.OfficialZip::varchar,
+    c.OfficialPhone::varchar, NULLIF(trim(COALESCE(e.FirstName, '') || ' ' || COALESCE(e.LastName, '')), ''), e.Email::varchar, e.Phone::varchar,
+    s.Name::varchar, s.Address1::varchar, s.Address2::varchar, s.City::varchar, s.State::varchar, s.ZipCode::varchar, s.Phone::varchar, CURRENT_DATE
+  FROM Clients c
+  LEFT JOIN Employees e ON e.EmployeeID = c.ManagerID
+  LEFT JOIN LATERAL (SELECT * FROM MgmtCoSettings x ORDER BY x.MgmtCoID LIMIT 1) s ON true
+  WHERE c.ClientID = $1
+$$;
+
+-- Miscellaneous letters ([PassesBadgesKeys]): "[GetMiscPassesBadgesKeysFieldCodeInfo]" @UnitAccountID -> the
+-- account's passes, badges and keys.
+CREATE OR REPLACE FUNCTION GetMiscPassesBadgesKeysFieldCodeInfo(UnitAccountID integer)
+RETURNS TABLE (PBKID integer, IssuedTo varchar, PBKType varchar, SerialNumber varchar, IssuedDate timestamp, Expires timestamp, Note text)
+LANGUAGE sql STABLE AS $$
+  SELECT k.PBKID, k.IssuedTo::varchar, t.PBKType::varchar, k.SerialNumber::varchar, k.IssuedDate::timestamp, k.Expires::timestamp, k.Note::text
+  FROM PassBadgeKeys k LEFT JOIN PassBadgeKeyTypes t ON t.TypeID = k.Type
+  WHERE k.UnitAccountID = $1 AND NOT k.IsDeleted
+  ORDER BY t.PBKType, k.IssuedDate, k.PBKID
+$$;
+
+-- Architectural letters' pictures: "[LoadArcPictures]" @ArcItemID -> the picture documents filed on the
+-- architectural request (DocumentID, DocTitle).
+CREATE OR REPLACE FUNCTION LoadArcPictures(ArcItemID integer)
+RETURNS TABLE (DocumentID integer, DocTitle varchar, Extension varchar, RefType integer, RefID integer, UploadDate timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT d.DocumentID, d.DocTitle::varchar, d.Extension::varchar, d.ItemType, d.ItemID, d.UploadDate
+  FROM Documents d
+  WHERE d.ItemType IN (53, 78) AND d.ItemID = $1 AND NOT d.IsDeleted
+    AND lower(COALESCE(d.Extension, '')) IN ('.jpg', '.jpeg', '.png', '.bmp', '.gif', 'jpg', 'jpeg', 'png', 'bmp', 'gif')
+  ORDER BY d.UploadDate, d.DocumentID
+$$;
+
+-- PrintEngine.LoadTemplate: "EXEC LoadTemplate <TemplateID>" -> the template (Template(row)).
+CREATE OR REPLACE FUNCTION LoadTemplate(TemplateID integer)
+RETURNS TABLE (TemplateID integer, Name varchar, Type integer, Filename text, Version timestamp, UseAsStage boolean, DefaultFollowUpDays integer,
+  DefaultAssessFine boolean, DefaultFineAmount numeric, AssignType integer, IsRTF boolean, Usage integer, InMailMatrix boolean, ClientID integer,
+  DateCreated timestamp, CreatedBy integer, LastModified timestamp, ModifiedBy integer, FileExists boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT t.TemplateID, t.Name::varchar, t.Type, t.FileName::text, t.Version, COALESCE(t.UseAsStage, false), COALESCE(t.DefaultFollowUpDays, 0),
+    COALESCE(t.DefaultAssessFine, false), COALESCE(t.DefaultFineAmount, 0), COALESCE(t.AssignType, 0), COALESCE(t.IsRTF, false),
+    COALESCE(t.Usage, t.UsageType, 0), COALESCE(t.InMailMatrix, false), t.ClientID, t.DateCreated, t.CreatedBy, t.LastModified, t.ModifiedBy,
+    t.DocBLOB IS NOT NULL
+  FROM Templates t WHERE t.TemplateID = $1 AND NOT t.IsDeleted
+$$;
+
+-- The print engine's field code catalog: "EXEC LoadAllFieldCodes" -> every field code (FieldCode(row)).
+CREATE OR REPLACE FUNCTION LoadAllFieldCodes()
+RETURNS TABLE (ID integer, Code varchar, Label varchar, Description text, Violation boolean, WorkOrder boolean, Delinquency boolean,
+  Miscellaneous boolean, Architectural boolean, MaintenanceCompany boolean, EscrowDocs boolean, ReportCoverSheet boolean, Email boolean,
+  IsImage boolean, DemoData text, Source text, SourceCC text, SourceVendor text, ColumnName varchar, FieldCodeType integer)
+LANGUAGE sql STABLE AS $$
+  SELECT f.FieldCodeID, f.Code::varchar, f.Label::varchar, f.Description, f.Violation, f.WorkOrder, f.Delinquency, f.Miscellaneous,
+    f.Architectural, f.MaintenanceCompany, f.EscrowDocs, f.ReportCoverSheet, f.Email, f.IsImage, f.DemoData, f.Source, f.SourceCC,
+    f.SourceVendor, COALESCE(f.ColumnName, replace(replace(f.Code, '[', ''), ']', ''))::varchar, f.FieldCodeType
+  FROM FieldCodes f WHERE NOT f.IsDeleted ORDER BY f.Code
+$$;
+
+-- frmLayoutObjectEditor: "EXEC LoadFieldCodes 2" -> the field codes of that kind (FieldCodeType), by code.
+CREATE OR REPLACE FUNCTION LoadFieldCodes(FieldCodeType integer)
+RETURNS TABLE (ID integer, Code varchar, Label varchar, Description text, FieldCodeType integer)
+LANGUAGE sql STABLE AS $$
+  SELECT f.FieldCodeID, f.Code::varchar, f.Label::varchar, f.Description, f.FieldCodeType
+  FROM FieldCodes f WHERE NOT f.IsDeleted AND COALESCE(f.FieldCodeType, 0) = $1 ORDER BY f.Code
+$$;
+
+-- The print engine's custom field codes: "EXEC LoadCFTypes" -> every custom field type (CFType(row)).
+CREATE OR REPLACE FUNCTION LoadCFTypes()
+RETURNS TABLE (CFTypeID integer, CFDisplayName text, CFTemplateCode varchar, CFDataType integer, CFLinkID integer, CFSearchTypeID integer,
+  SearchTypeName varchar, ClientID integer, TargetRefType integer, FSI boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT t.ID, t.CFDisplayName::text, t.CFTemplateCode::varchar, t.CFDataType, t.CFLinkID, t.CFSearchTypeID, s.SearchTypeName::varchar, t.ClientID,
+    t.CFTargetRefTypeID, t.FSI::boolean
+  FROM CFTypes t LEFT JOIN CFSearchTypes s ON s.ID = t.CFSearchTypeID
+  WHERE NOT t.IsDeleted ORDER BY t.CFDisplayName, t.ID
 $$;
