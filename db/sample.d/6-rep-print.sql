@@ -26,3 +26,13 @@ INSERT INTO ThirdPartyPrinterOptions (PrinterID, Name, PossibleValues, DefaultVa
   (4, 'colored ink', 'True, False', 'False', 3), (4, 'double-sided', 'True, False', 'False', 4),
   (5, 'certified-hm', 'True, False', 'False', 1), (5, 'duplex-hm', 'True, False', 'False', 2),
   (5, 'color-hm', 'True, False', 'False', 3), (5, 'include return envelopes-hm', 'True, False', 'False', 4);
+
+-- Field codes of report cover sheets (the print engine merges each from the column of its name).
+DELETE FROM FieldCodes WHERE ReportCoverSheet;
+INSERT INTO FieldCodes (FieldCodeType, Code, Label, Description, Editable, ReportCoverSheet, DemoData) VALUES
+  (0, '[ClientName]', 'Association name', 'The association''s name', false, true, 'Willow Creek HOA'),
+  (0, '[ClientLegalName]', 'Association legal name', 'The association''s legal name', false, true, 'Willow Creek Homeowners Association'),
+  (0, '[ManagerName]', 'Manager', 'The association''s manager', false, true, 'Maria Lopez'),
+  (0, '[MgmtCoName]', 'Management company', 'The management company''s name', false, true, 'Lakeside Property Management'),
+  (0, '[ReportStartDate]', 'Report start date', 'The first day the reports cover', false, true, '01/01/2026'),
+  (0, '[ReportEndDate]', 'Report end date', 'The last day the reports cover', false, true, '01/31/2026');

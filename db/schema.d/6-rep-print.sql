@@ -88,3 +88,5 @@ ALTER TABLE FieldCodes ADD COLUMN IF NOT EXISTS Source text;
 ALTER TABLE FieldCodes ADD COLUMN IF NOT EXISTS SourceCC text;
 ALTER TABLE FieldCodes ADD COLUMN IF NOT EXISTS SourceVendor text;
 ALTER TABLE FieldCodes ADD COLUMN IF NOT EXISTS ColumnName varchar(100);
+-- The catalog's ID as the template code reads it ("SELECT ID, Code FROM FieldCodes").
+ALTER TABLE FieldCodes ADD COLUMN IF NOT EXISTS ID integer GENERATED ALWAYS AS (FieldCodeID) STORED;

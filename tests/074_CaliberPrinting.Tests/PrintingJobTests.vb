@@ -1,0 +1,53 @@
+Imports System.IO
+Imports System.Reflection
+Imports AlmeVo.Enums
+Imports CaliberPrinting
+Imports Xunit
+
+' Printed documents through the print engine and its functions, on the local database: a report
+' package's cover sheet, and the e-mail details of a letter.
+Public Class PrintingJobTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        ' The print engine's own data object (its Globals module) and the shared objects', as the
+        ' program's start sets them.
+        GetType(PrintEngine).Assembly.GetType("CaliberPrinting.Globals").GetProperty("DT").SetValue(Nothing, mDB.Data)
+        Common_Objects.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, UserTypes.Employee, "manager", "")
+    End Sub
+
+    ' Report cover sheets: a saved cover sheet template printed for an association carries the
+    ' association's legal name and its manager where the template names them.
+    <Fact>
+    Public Sub ACoverSheet_MergesTheAssociationsFields()
+        Dim er As String = ""
+        Dim t As New Common_Objects.Template(SharedObjects.Globals.gUsr) With {
+            .Name = "Board packet cover", .FileName = "cover-" & Guid.NewGuid.ToString("N") & ".rtf", .IsRTF = True,
+            .RTF = "{\rtf1\ansi Prepared for [ClientLegalName] by [ManagerName]\par}"}
+        Assert.True(t.SaveRTFToTemplatesFolder(er), er)
+        Assert.True(t.Save(er), er)
+
+        Dim pe As New PrintEngine
+        Dim job As New Common_Objects.PrintLetterJobItem With {.JobItemType = ObjectTypes.CoverSheet, .TemplateID = t.TemplateID, .ClientID = 1,
+                                                               .StartDate = #1/1/2026#, .EndDate = #1/31/2026#}
+        Assert.True(pe.GenerateDocuments(New List(Of Common_Objects.PrintLetterJobItem) From {job}, er, Nothing), er)
+        Dim text As String = File.ReadAllText(pe.Documents.Single().FilePathRTF)
+        Assert.Contains("Prepared for Willow Creek Homeowners Association by Maria Lopez", text)
+    End Sub
+
+    ' E-mailed letters: a letter to a homeowner goes to the contact's address, from the association's manager.
+    <Fact>
+    Public Sub ALettersEmailDetails_ComeFromTheRecipientAndTheAssociation()
+        Dim recipientEmail As String = "", managerName As String = "", managerEmail As String = "", recipientName As String = "", clientName As String = ""
+        Functions.GetEmailParameters(ObjectTypes.Contact, 1, 1, 0, recipientEmail, managerName, managerEmail, recipientName, clientName)
+        Assert.Equal("james.carter@example.com", recipientEmail)
+        Assert.Equal("James Carter", recipientName)
+        Assert.Equal("Maria Lopez", managerName)
+        Assert.Equal("maria.lopez@example.com", managerEmail)
+        Assert.Equal("Willow Creek HOA", clientName)
+    End Sub
+End Class
