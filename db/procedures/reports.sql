@@ -458,10 +458,10 @@ BEGIN
   RETURN QUERY SELECT v_id;
 END $$;
 
--- "EXEC SaveWebDocRecordOverwrite <DocID>, <ClientID>, <WebCategoryID>, <Resale>, '<report name>'": the
+-- "EXEC SaveWebDocRecordOverwrite <DocID>, <ClientID>, <WebCategoryID>, <Resale 0/1>, '<report name>'": the
 -- package posted today under the same title in the folder is replaced by the new document; else the
 -- new document is posted.
-CREATE OR REPLACE FUNCTION SaveWebDocRecordOverwrite(DocID integer, ClientID integer, WebCategoryID integer, Resale boolean, ReportName varchar)
+CREATE OR REPLACE FUNCTION SaveWebDocRecordOverwrite(DocID integer, ClientID integer, WebCategoryID integer, Resale integer, ReportName varchar)
 RETURNS void LANGUAGE plpgsql AS $$
 DECLARE v_webdoc integer;
 BEGIN
@@ -470,9 +470,9 @@ BEGIN
       AND d.UploadDate::date = CURRENT_DATE
     ORDER BY w.WebDocID DESC LIMIT 1;
   IF v_webdoc IS NULL THEN
-    INSERT INTO WebDocs (DocID, ClientID, CategoryID, IsDeleted, Resale) VALUES ($1, $2, $3, false, COALESCE($4, false));
+    INSERT INTO WebDocs (DocID, ClientID, CategoryID, IsDeleted, Resale) VALUES ($1, $2, $3, false, COALESCE($4, 0) <> 0);
   ELSE
-    UPDATE WebDocs w SET DocID = $1, Resale = COALESCE($4, false) WHERE w.WebDocID = v_webdoc;
+    UPDATE WebDocs w SET DocID = $1, Resale = COALESCE($4, 0) <> 0 WHERE w.WebDocID = v_webdoc;
   END IF;
 END $$;
 
