@@ -59,6 +59,7 @@ CREATE TABLE IF NOT EXISTS PrintErrorLog (
 ALTER TABLE EmailReports ADD COLUMN IF NOT EXISTS DateCreated timestamp DEFAULT LOCALTIMESTAMP;
 
 -- Whether a report package posted to a client's portal is a resale document (SaveWebDocRecordOverwrite).
+CREATE TABLE IF NOT EXISTS WebDocs (WebDocID serial PRIMARY KEY);
 ALTER TABLE WebDocs ADD COLUMN IF NOT EXISTS Resale boolean NOT NULL DEFAULT false;
 
 -- A template's document and its record stamps (Template.GetRTFFromDatabase reads DocBLOB; Template(row)
