@@ -3,3 +3,361 @@
 -- SELECT * FROM name(a, b), binding parameters by position; output parameters are read from the
 -- columns of the same name. Each is written from what its callers send and read. Loaded by
 -- db/setup.sh after db/schema.sql.
+
+-- ---------------------------------------------------------------------------------------------
+-- Financial reports of 089_Reports (AR aging, general ledger, budgets, bank and check registers,
+-- AP distribution). Flags sent as 1/0 in EXEC texts are integer parameters.
+
+-- AR items of a client open at a date: a charge's amount less what was applied to it by then, a
+-- payment's (negative) amount plus what of it was applied; reversed and deleted ones left out.
+CREATE OR REPLACE FUNCTION rep_ar_open(p_clientid integer, p_asof timestamp)
+RETURNS TABLE (ARTransactionID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
+               PostingDate timestamp, Description varchar, Amount numeric(19,4), Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT t.ARTransactionID, t.UnitAccountID, t.TAcctID, t.PostingCodeID, COALESCE(NULLIF(t.CCID, 0), pc.CostCenterID, 0), t.PostingDate,
+         t.Description::varchar, t.Amount,
+         t.Amount - CASE WHEN t.Amount >= 0
+           THEN COALESCE((SELECT sum(a.Amount) FROM AppliedPayments a WHERE a.ARTransChargeID = t.ARTransactionID AND NOT COALESCE(a.IsDeleted, false)
+                           AND COALESCE(a.PostingDate, t.PostingDate) <= COALESCE(p_asof, 'infinity')), 0)
+           ELSE -COALESCE((SELECT sum(a.Amount) FROM AppliedPayments a WHERE a.ARTransPaymentID = t.ARTransactionID AND NOT COALESCE(a.IsDeleted, false)
+                           AND COALESCE(a.PostingDate, t.PostingDate) <= COALESCE(p_asof, 'infinity')), 0) END
+  FROM ARTransactions t LEFT JOIN PostingCodes pc ON pc.PostingCodeID = t.PostingCodeID
+  WHERE t.ClientID = p_clientid AND t.PostingDate <= COALESCE(p_asof, 'infinity')
+    AND NOT COALESCE(t.Reversed, false) AND NOT COALESCE(t.IsDeleted, false) AND COALESCE(t.ReversalID, 0) = 0;
+$$;
+
+-- A homeowner account as the aging reports show it: home, group, primary contact, owner kind, last payment.
+CREATE OR REPLACE FUNCTION rep_ar_account(p_clientid integer, p_asof timestamp)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, UnitID integer, GroupID integer, GroupName varchar, GroupCode varchar,
+               LotNumber integer, UnitNumber varchar, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar,
+               DisplayName varchar, FirstName1 varchar, LastName1 varchar, Status varchar, AlternateStatus varchar, PriorOwner boolean,
+               LastPaymentDate timestamp, LastPaymentAmount numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT ua.UnitAccountID, ua.AccountNumber::varchar, ua.UnitID, ua.GroupID, g.GroupName::varchar, g.GroupCode::varchar,
+         u.LotNumber, u.UnitNumber::varchar, u.Address1::varchar, u.Address2::varchar, u.City::varchar, u.State::varchar, u.ZipCode::varchar,
+         c.DisplayName::varchar, c.FirstName1::varchar, c.LastName1::varchar, NULL::varchar, NULL::varchar, NOT COALESCE(ua.IsCurrent, true),
+         lp.PostingDate, -lp.Amount
+  FROM UnitAccounts ua LEFT JOIN Units u ON u.UnitID = ua.UnitID LEFT JOIN Groups g ON g.GroupID = ua.GroupID
+  LEFT JOIN LATERAL (SELECT ct.DisplayName, ct.FirstName1, ct.LastName1 FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID
+                     WHERE l.UnitAccountID = ua.UnitAccountID ORDER BY l.IsPrimary DESC NULLS LAST, l.ContactID LIMIT 1) c ON true
+  LEFT JOIN LATERAL (SELECT t.PostingDate, t.Amount FROM ARTransactions t WHERE t.UnitAccountID = ua.UnitAccountID AND t.Amount < 0
+                     AND t.PostingDate <= COALESCE(p_asof, 'infinity') AND NOT COALESCE(t.IsDeleted, false) AND NOT COALESCE(t.Reversed, false)
+                     ORDER BY t.PostingDate DESC, t.ARTransactionID DESC LIMIT 1) lp ON true
+  WHERE ua.ClientID = p_clientid AND NOT COALESCE(ua.IsDeleted, false);
+$$;
+
+-- The open balance of each homeowner account at a date, optionally one row per transaction account
+-- (p_bytacct), posting code (p_bypc) or cost center (p_bycc); p_cc > 0 keeps that cost center's
+-- items, p_pcids (a comma list) those posting codes; p_from/p_to keep items posted in that range.
+CREATE OR REPLACE FUNCTION rep_ar_balances(p_clientid integer, p_prior integer, p_current integer, p_asof timestamp, p_cc integer,
+  p_bytacct boolean, p_bypc boolean, p_bycc boolean, p_pcids text, p_from timestamp DEFAULT NULL, p_to timestamp DEFAULT NULL)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, UnitID integer, GroupID integer, GroupName varchar, GroupCode varchar,
+               LotNumber integer, UnitNumber varchar, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar,
+               DisplayName varchar, FirstName1 varchar, LastName1 varchar, Status varchar, AlternateStatus varchar, PriorOwner boolean,
+               LastPaymentDate timestamp, LastPaymentAmount numeric(19,4), TAcctID integer, TAcctName varchar, PostingCodeID integer,
+               PostingCode varchar, CostCenterID integer, CostCenterName varchar, Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT a.UnitAccountID, a.AccountNumber, a.UnitID, a.GroupID, a.GroupName, a.GroupCode, a.LotNumber, a.UnitNumber, a.Address1, a.Address2,
+         a.City, a.State, a.ZipCode, a.DisplayName, a.FirstName1, a.LastName1, a.Status, a.AlternateStatus, a.PriorOwner, a.LastPaymentDate,
+         a.LastPaymentAmount, x.TAcctID, ta.TAcctName::varchar, x.PostingCodeID, pc.PostingCode::varchar, x.CostCenterID, cc.CostCenterName::varchar, x.Balance
+  FROM (SELECT o.UnitAccountID, CASE WHEN p_bytacct THEN o.TAcctID END AS TAcctID, CASE WHEN p_bypc THEN o.PostingCodeID END AS PostingCodeID,
+               CASE WHEN p_bycc THEN o.CostCenterID END AS CostCenterID, sum(o.Balance) AS Balance
+        FROM rep_ar_open(p_clientid, p_asof) o
+        WHERE (COALESCE(p_cc, 0) <= 0 OR o.CostCenterID = p_cc)
+          AND (NULLIF(trim(COALESCE(p_pcids, '')), '') IS NULL OR o.PostingCodeID::text = ANY (string_to_array(replace(p_pcids, ' ', ''), ',')))
+          AND o.PostingDate >= COALESCE(p_from, '-infinity') AND o.PostingDate <= COALESCE(p_to, 'infinity')
+        GROUP BY 1, 2, 3, 4) x
+  JOIN rep_ar_account(p_clientid, p_asof) a ON a.UnitAccountID = x.UnitAccountID
+  LEFT JOIN TransactionAccounts ta ON ta.TAcctID = x.TAcctID LEFT JOIN PostingCodes pc ON pc.PostingCodeID = x.PostingCodeID
+  LEFT JOIN CostCenters cc ON cc.CostCenterID = x.CostCenterID
+  WHERE (COALESCE(p_prior, 1) <> 0 OR NOT a.PriorOwner) AND (COALESCE(p_current, 1) <> 0 OR a.PriorOwner)
+  ORDER BY a.AccountNumber, x.TAcctID, x.PostingCodeID;
+$$;
+
+-- The open items posted in a range (the aging buckets' detail lines).
+CREATE OR REPLACE FUNCTION rep_ar_detail(p_clientid integer, p_from timestamp, p_to timestamp, p_asof timestamp, p_cc integer)
+RETURNS TABLE (ARTransactionID integer, UnitAccountID integer, AccountNumber varchar, GroupID integer, PriorOwner boolean, TAcctID integer, TAcctName varchar,
+               PostingCodeID integer, PostingCode varchar, CostCenterID integer, PostingDate timestamp, Description varchar, Amount numeric(19,4), Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT o.ARTransactionID, o.UnitAccountID, ua.AccountNumber::varchar, ua.GroupID, NOT COALESCE(ua.IsCurrent, true), o.TAcctID, ta.TAcctName::varchar,
+         o.PostingCodeID, pc.PostingCode::varchar, o.CostCenterID, o.PostingDate, o.Description, o.Amount, o.Balance
+  FROM rep_ar_open(p_clientid, COALESCE(p_asof, p_to)) o JOIN UnitAccounts ua ON ua.UnitAccountID = o.UnitAccountID
+  LEFT JOIN TransactionAccounts ta ON ta.TAcctID = o.TAcctID LEFT JOIN PostingCodes pc ON pc.PostingCodeID = o.PostingCodeID
+  WHERE o.PostingDate >= COALESCE(p_from, '-infinity') AND o.PostingDate <= COALESCE(p_to, 'infinity') AND o.Balance <> 0
+    AND (COALESCE(p_cc, 0) <= 0 OR o.CostCenterID = p_cc)
+  ORDER BY ua.AccountNumber, o.PostingDate, o.ARTransactionID;
+$$;
+
+-- Open balance by posting code (the posting code summaries), over a range when given.
+CREATE OR REPLACE FUNCTION rep_ar_pcsummary(p_clientid integer, p_prior integer, p_current integer, p_asof timestamp, p_cc integer,
+  p_from timestamp DEFAULT NULL, p_to timestamp DEFAULT NULL, p_bytacct boolean DEFAULT false)
+RETURNS TABLE (PostingCodeID integer, PostingCode varchar, TAcctID integer, Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT b.PostingCodeID, b.PostingCode, b.TAcctID, sum(b.Balance)
+  FROM rep_ar_balances(p_clientid, p_prior, p_current, p_asof, p_cc, p_bytacct, true, false, NULL, p_from, p_to) b
+  GROUP BY 1, 2, 3 ORDER BY 2, 3;
+$$;
+
+-- Each account's open balance split into the four aging ranges (the combined aging loads).
+CREATE OR REPLACE FUNCTION rep_ar_combined(p_clientid integer, d90a timestamp, d90b timestamp, d60a timestamp, d60b timestamp, d30a timestamp, d30b timestamp,
+  d0a timestamp, d0b timestamp, p_asof timestamp, p_prior integer, p_current integer, p_cc integer, p_pcids text, p_bypc boolean)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, GroupID integer, PriorOwner boolean, LastPaymentDate timestamp, LastPaymentAmount numeric(19,4),
+               TAcctID integer, TAcctName varchar, PostingCodeID integer, PostingCode varchar,
+               Late90 numeric(19,4), Late60 numeric(19,4), Late30 numeric(19,4), "current" numeric(19,4), Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT b.UnitAccountID, b.AccountNumber, b.GroupID, b.PriorOwner, b.LastPaymentDate, b.LastPaymentAmount, b.TAcctID, b.TAcctName,
+         CASE WHEN p_bypc THEN b.PostingCodeID END, CASE WHEN p_bypc THEN b.PostingCode END,
+         sum(b.Balance) FILTER (WHERE b.PostingDate BETWEEN COALESCE(d90a, '-infinity') AND COALESCE(d90b, 'infinity')),
+         sum(b.Balance) FILTER (WHERE b.PostingDate BETWEEN COALESCE(d60a, '-infinity') AND COALESCE(d60b, 'infinity')),
+         sum(b.Balance) FILTER (WHERE b.PostingDate BETWEEN COALESCE(d30a, '-infinity') AND COALESCE(d30b, 'infinity')),
+         sum(b.Balance) FILTER (WHERE b.PostingDate BETWEEN COALESCE(d0a, '-infinity') AND COALESCE(d0b, 'infinity')),
+         sum(b.Balance)
+  FROM (SELECT d.*, a.LastPaymentDate, a.LastPaymentAmount FROM rep_ar_detail(p_clientid, NULL, p_asof, p_asof, p_cc) d
+        JOIN rep_ar_account(p_clientid, p_asof) a ON a.UnitAccountID = d.UnitAccountID
+        WHERE (COALESCE(p_prior, 1) <> 0 OR NOT d.PriorOwner) AND (COALESCE(p_current, 1) <> 0 OR d.PriorOwner)
+          AND (NULLIF(trim(COALESCE(p_pcids, '')), '') IS NULL OR d.PostingCodeID::text = ANY (string_to_array(replace(p_pcids, ' ', ''), ',')))) b
+  GROUP BY 1, 2, 3, 4, 5, 6, 7, 8, 9, 10 ORDER BY 2, 7;
+$$;
+
+CREATE OR REPLACE FUNCTION rep_ar_pccombined(p_clientid integer, d90a timestamp, d90b timestamp, d60a timestamp, d60b timestamp, d30a timestamp, d30b timestamp,
+  d0a timestamp, d0b timestamp, p_asof timestamp, p_prior integer, p_current integer, p_cc integer)
+RETURNS TABLE (PostingCodeID integer, PostingCode varchar, Late90 numeric(19,4), Late60 numeric(19,4), Late30 numeric(19,4), "current" numeric(19,4), Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT c.PostingCodeID, c.PostingCode, sum(c.Late90), sum(c.Late60), sum(c.Late30), sum(c."current"), sum(c.Balance)
+  FROM rep_ar_combined(p_clientid, d90a, d90b, d60a, d60b, d30a, d30b, d0a, d0b, p_asof, p_prior, p_current, p_cc, NULL, true) c
+  GROUP BY 1, 2 ORDER BY 2;
+$$;
+-- ArAgingReportDetail: each homeowner account's open balance at the as-of date.
+CREATE OR REPLACE FUNCTION GetLateClientOpenBalances(p_clientid integer, p_prior integer, p_asof timestamp)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, UnitID integer, GroupID integer, GroupName varchar, GroupCode varchar,
+               LotNumber integer, UnitNumber varchar, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar,
+               DisplayName varchar, FirstName1 varchar, LastName1 varchar, Status varchar, AlternateStatus varchar, PriorOwner boolean,
+               LastPaymentDate timestamp, LastPaymentAmount numeric(19,4), TAcctID integer, TAcctName varchar, PostingCodeID integer,
+               PostingCode varchar, CostCenterID integer, CostCenterName varchar, Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_balances(p_clientid, p_prior, 1, p_asof, 0, false, false, false, NULL) $$;
+
+-- ArAgingReportDetailBySingleCC: the same for one cost center.
+CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesSingleCC(p_clientid integer, p_prior integer, p_asof timestamp, p_cc integer)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, UnitID integer, GroupID integer, GroupName varchar, GroupCode varchar,
+               LotNumber integer, UnitNumber varchar, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar,
+               DisplayName varchar, FirstName1 varchar, LastName1 varchar, Status varchar, AlternateStatus varchar, PriorOwner boolean,
+               LastPaymentDate timestamp, LastPaymentAmount numeric(19,4), TAcctID integer, TAcctName varchar, PostingCodeID integer,
+               PostingCode varchar, CostCenterID integer, CostCenterName varchar, Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_balances(p_clientid, p_prior, 1, p_asof, p_cc, false, false, false, NULL) $$;
+
+-- ARAgingReportByPostingCodeSelection: open balance by transaction account of the chosen posting codes.
+CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesByPC(p_clientid integer, p_prior integer, p_current integer, p_asof timestamp, p_lastpayment integer, p_pcids text)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, UnitID integer, GroupID integer, GroupName varchar, GroupCode varchar,
+               LotNumber integer, UnitNumber varchar, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar,
+               DisplayName varchar, FirstName1 varchar, LastName1 varchar, Status varchar, AlternateStatus varchar, PriorOwner boolean,
+               LastPaymentDate timestamp, LastPaymentAmount numeric(19,4), TAcctID integer, TAcctName varchar, PostingCodeID integer,
+               PostingCode varchar, CostCenterID integer, CostCenterName varchar, Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_balances(p_clientid, p_prior, p_current, p_asof, 0, true, false, false, p_pcids) $$;
+
+-- ARAgingReportByPostingCodeSelectionAndSingleCC: the same for one cost center.
+CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesByPCCC(p_clientid integer, p_prior integer, p_current integer, p_asof timestamp, p_lastpayment integer, p_pcids text, p_cc integer)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, UnitID integer, GroupID integer, GroupName varchar, GroupCode varchar,
+               LotNumber integer, UnitNumber varchar, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar,
+               DisplayName varchar, FirstName1 varchar, LastName1 varchar, Status varchar, AlternateStatus varchar, PriorOwner boolean,
+               LastPaymentDate timestamp, LastPaymentAmount numeric(19,4), TAcctID integer, TAcctName varchar, PostingCodeID integer,
+               PostingCode varchar, CostCenterID integer, CostCenterName varchar, Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_balances(p_clientid, p_prior, p_current, p_asof, p_cc, true, false, false, p_pcids) $$;
+
+-- AR aging by transaction account: each account's open balance on each transaction account.
+CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesByTAcct(p_clientid integer, p_prior integer, p_current integer, p_asof timestamp, p_flag integer DEFAULT 0)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, UnitID integer, GroupID integer, GroupName varchar, GroupCode varchar,
+               LotNumber integer, UnitNumber varchar, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar,
+               DisplayName varchar, FirstName1 varchar, LastName1 varchar, Status varchar, AlternateStatus varchar, PriorOwner boolean,
+               LastPaymentDate timestamp, LastPaymentAmount numeric(19,4), TAcctID integer, TAcctName varchar, PostingCodeID integer,
+               PostingCode varchar, CostCenterID integer, CostCenterName varchar, Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_balances(p_clientid, p_prior, p_current, p_asof, 0, true, false, false, NULL) $$;
+
+-- ARAgingReportByCCSingle: the same for one cost center.
+CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesByTAcctSingleCC(p_clientid integer, p_prior integer, p_current integer, p_asof timestamp, p_flag integer, p_cc integer)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, UnitID integer, GroupID integer, GroupName varchar, GroupCode varchar,
+               LotNumber integer, UnitNumber varchar, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar,
+               DisplayName varchar, FirstName1 varchar, LastName1 varchar, Status varchar, AlternateStatus varchar, PriorOwner boolean,
+               LastPaymentDate timestamp, LastPaymentAmount numeric(19,4), TAcctID integer, TAcctName varchar, PostingCodeID integer,
+               PostingCode varchar, CostCenterID integer, CostCenterName varchar, Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_balances(p_clientid, p_prior, p_current, p_asof, p_cc, true, false, false, NULL) $$;
+
+-- ARAgingReportByCC: by transaction account and cost center.
+CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesByTAcctCC(p_clientid integer, p_prior integer, p_current integer, p_asof timestamp, p_flag integer)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, UnitID integer, GroupID integer, GroupName varchar, GroupCode varchar,
+               LotNumber integer, UnitNumber varchar, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar,
+               DisplayName varchar, FirstName1 varchar, LastName1 varchar, Status varchar, AlternateStatus varchar, PriorOwner boolean,
+               LastPaymentDate timestamp, LastPaymentAmount numeric(19,4), TAcctID integer, TAcctName varchar, PostingCodeID integer,
+               PostingCode varchar, CostCenterID integer, CostCenterName varchar, Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_balances(p_clientid, p_prior, p_current, p_asof, 0, true, false, true, NULL) $$;
+
+-- ARAgingReportByPostingCodeSelectionCC: by transaction account and cost center, of the chosen posting codes.
+CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesByTAcctCCPC(p_clientid integer, p_prior integer, p_current integer, p_asof timestamp, p_flag integer, p_pcids text)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, UnitID integer, GroupID integer, GroupName varchar, GroupCode varchar,
+               LotNumber integer, UnitNumber varchar, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar,
+               DisplayName varchar, FirstName1 varchar, LastName1 varchar, Status varchar, AlternateStatus varchar, PriorOwner boolean,
+               LastPaymentDate timestamp, LastPaymentAmount numeric(19,4), TAcctID integer, TAcctName varchar, PostingCodeID integer,
+               PostingCode varchar, CostCenterID integer, CostCenterName varchar, Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_balances(p_clientid, p_prior, p_current, p_asof, 0, true, false, true, p_pcids) $$;
+
+-- ARAgingDetailByPC: by transaction account and posting code.
+CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesByTAcctPC(p_clientid integer, p_prior integer, p_asof timestamp)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, UnitID integer, GroupID integer, GroupName varchar, GroupCode varchar,
+               LotNumber integer, UnitNumber varchar, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar,
+               DisplayName varchar, FirstName1 varchar, LastName1 varchar, Status varchar, AlternateStatus varchar, PriorOwner boolean,
+               LastPaymentDate timestamp, LastPaymentAmount numeric(19,4), TAcctID integer, TAcctName varchar, PostingCodeID integer,
+               PostingCode varchar, CostCenterID integer, CostCenterName varchar, Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_balances(p_clientid, p_prior, 1, p_asof, 0, true, true, false, NULL) $$;
+
+-- Posting code summary of the open balances at the as-of date.
+CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesPCSummary(p_clientid integer, p_prior integer, p_current integer, p_asof timestamp)
+RETURNS TABLE (PostingCodeID integer, PostingCode varchar, TAcctID integer, Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_pcsummary(p_clientid, p_prior, p_current, p_asof, 0) $$;
+
+-- The same for one cost center.
+CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesPCSummarySingleCC(p_clientid integer, p_prior integer, p_current integer, p_asof timestamp, p_cc integer)
+RETURNS TABLE (PostingCodeID integer, PostingCode varchar, TAcctID integer, Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_pcsummary(p_clientid, p_prior, p_current, p_asof, p_cc) $$;
+
+-- The posting code summary of the cost center aging reports.
+CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesPCSummaryCC(p_clientid integer, p_prior integer, p_current integer, p_asof timestamp)
+RETURNS TABLE (PostingCodeID integer, PostingCode varchar, TAcctID integer, Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_pcsummary(p_clientid, p_prior, p_current, p_asof, 0) $$;
+
+-- Posting code summary by transaction account.
+CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesPCSummaryByTAcct(p_clientid integer, p_prior integer, p_current integer, p_asof timestamp)
+RETURNS TABLE (PostingCodeID integer, PostingCode varchar, TAcctID integer, Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_pcsummary(p_clientid, p_prior, p_current, p_asof, 0, NULL, NULL, true) $$;
+
+-- The same for one cost center.
+CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesPCSummaryByTAcctSingleCC(p_clientid integer, p_prior integer, p_current integer, p_asof timestamp, p_cc integer)
+RETURNS TABLE (PostingCodeID integer, PostingCode varchar, TAcctID integer, Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_pcsummary(p_clientid, p_prior, p_current, p_asof, p_cc, NULL, NULL, true) $$;
+
+-- Posting code summary of the items posted in one aging range.
+CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesByRangePCSummary(p_clientid integer, p_from timestamp, p_to timestamp, p_asof timestamp, p_prior integer, p_current integer)
+RETURNS TABLE (PostingCodeID integer, PostingCode varchar, TAcctID integer, Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_pcsummary(p_clientid, p_prior, p_current, p_asof, 0, p_from, p_to) $$;
+
+-- The same for one cost center.
+CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesByRangePCSummarySingleCC(p_clientid integer, p_from timestamp, p_to timestamp, p_asof timestamp, p_prior integer, p_current integer, p_cc integer)
+RETURNS TABLE (PostingCodeID integer, PostingCode varchar, TAcctID integer, Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_pcsummary(p_clientid, p_prior, p_current, p_asof, p_cc, p_from, p_to) $$;
+
+-- The same in the cost center aging reports.
+CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesByRangePCSummaryCC(p_clientid integer, p_from timestamp, p_to timestamp, p_asof timestamp, p_prior integer, p_current integer)
+RETURNS TABLE (PostingCodeID integer, PostingCode varchar, TAcctID integer, Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_pcsummary(p_clientid, p_prior, p_current, p_asof, 0, p_from, p_to) $$;
+
+-- Range posting code summary by transaction account.
+CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesByRangePCSummaryTAcctID(p_clientid integer, p_from timestamp, p_to timestamp, p_asof timestamp, p_prior integer, p_current integer)
+RETURNS TABLE (PostingCodeID integer, PostingCode varchar, TAcctID integer, Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_pcsummary(p_clientid, p_prior, p_current, p_asof, 0, p_from, p_to, true) $$;
+
+-- The same for one cost center.
+CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesByRangePCSummaryTAcctIDCC(p_clientid integer, p_from timestamp, p_to timestamp, p_asof timestamp, p_prior integer, p_current integer, p_cc integer)
+RETURNS TABLE (PostingCodeID integer, PostingCode varchar, TAcctID integer, Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_pcsummary(p_clientid, p_prior, p_current, p_asof, p_cc, p_from, p_to, true) $$;
+
+-- Posting code totals of the four aging ranges at once.
+CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesByRangePCSummaryCombined(p_clientid integer, d90a timestamp, d90b timestamp, d60a timestamp, d60b timestamp, d30a timestamp, d30b timestamp, d0a timestamp, d0b timestamp, p_asof timestamp, p_prior integer, p_current integer)
+RETURNS TABLE (PostingCodeID integer, PostingCode varchar, Late90 numeric(19,4), Late60 numeric(19,4), Late30 numeric(19,4), "current" numeric(19,4), Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_pccombined(p_clientid, d90a, d90b, d60a, d60b, d30a, d30b, d0a, d0b, p_asof, p_prior, p_current, 0) $$;
+
+-- The same for one cost center.
+CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesByRangePCSummaryCombinedSingleCC(p_clientid integer, d90a timestamp, d90b timestamp, d60a timestamp, d60b timestamp, d30a timestamp, d30b timestamp, d0a timestamp, d0b timestamp, p_asof timestamp, p_prior integer, p_current integer, p_cc integer)
+RETURNS TABLE (PostingCodeID integer, PostingCode varchar, Late90 numeric(19,4), Late60 numeric(19,4), Late30 numeric(19,4), "current" numeric(19,4), Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_pccombined(p_clientid, d90a, d90b, d60a, d60b, d30a, d30b, d0a, d0b, p_asof, p_prior, p_current, p_cc) $$;
+
+-- Open balance by transaction account of the items posted in one aging range.
+CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesByRangeTAcct(p_clientid integer, p_from timestamp, p_to timestamp, p_asof timestamp, p_flag integer DEFAULT 0)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, UnitID integer, GroupID integer, GroupName varchar, GroupCode varchar,
+               LotNumber integer, UnitNumber varchar, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar,
+               DisplayName varchar, FirstName1 varchar, LastName1 varchar, Status varchar, AlternateStatus varchar, PriorOwner boolean,
+               LastPaymentDate timestamp, LastPaymentAmount numeric(19,4), TAcctID integer, TAcctName varchar, PostingCodeID integer,
+               PostingCode varchar, CostCenterID integer, CostCenterName varchar, Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_balances(p_clientid, 1, 1, p_asof, 0, true, false, false, NULL, p_from, p_to) $$;
+
+-- The same by cost center.
+CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesByRangeTAcctCC(p_clientid integer, p_from timestamp, p_to timestamp, p_asof timestamp)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, UnitID integer, GroupID integer, GroupName varchar, GroupCode varchar,
+               LotNumber integer, UnitNumber varchar, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar,
+               DisplayName varchar, FirstName1 varchar, LastName1 varchar, Status varchar, AlternateStatus varchar, PriorOwner boolean,
+               LastPaymentDate timestamp, LastPaymentAmount numeric(19,4), TAcctID integer, TAcctName varchar, PostingCodeID integer,
+               PostingCode varchar, CostCenterID integer, CostCenterName varchar, Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_balances(p_clientid, 1, 1, p_asof, 0, true, false, true, NULL, p_from, p_to) $$;
+
+-- The same by cost center, of the chosen posting codes.
+CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesByRangeTAcctCCPC(p_clientid integer, p_from timestamp, p_to timestamp, p_asof timestamp, p_pcids text)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, UnitID integer, GroupID integer, GroupName varchar, GroupCode varchar,
+               LotNumber integer, UnitNumber varchar, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar,
+               DisplayName varchar, FirstName1 varchar, LastName1 varchar, Status varchar, AlternateStatus varchar, PriorOwner boolean,
+               LastPaymentDate timestamp, LastPaymentAmount numeric(19,4), TAcctID integer, TAcctName varchar, PostingCodeID integer,
+               PostingCode varchar, CostCenterID integer, CostCenterName varchar, Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_balances(p_clientid, 1, 1, p_asof, 0, true, false, true, p_pcids, p_from, p_to) $$;
+
+-- The same for one cost center.
+CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesByRangeTAcctSingleCC(p_clientid integer, p_from timestamp, p_to timestamp, p_asof timestamp, p_flag integer, p_cc integer)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, UnitID integer, GroupID integer, GroupName varchar, GroupCode varchar,
+               LotNumber integer, UnitNumber varchar, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar,
+               DisplayName varchar, FirstName1 varchar, LastName1 varchar, Status varchar, AlternateStatus varchar, PriorOwner boolean,
+               LastPaymentDate timestamp, LastPaymentAmount numeric(19,4), TAcctID integer, TAcctName varchar, PostingCodeID integer,
+               PostingCode varchar, CostCenterID integer, CostCenterName varchar, Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_balances(p_clientid, 1, 1, p_asof, p_cc, true, false, false, NULL, p_from, p_to) $$;
+
+-- Each account's open balance by transaction account in the four aging ranges at once.
+CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesByRangeTAcctCombined(p_clientid integer, d90a timestamp, d90b timestamp, d60a timestamp, d60b timestamp, d30a timestamp, d30b timestamp, d0a timestamp, d0b timestamp, p_asof timestamp, p_flag integer DEFAULT 0)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, GroupID integer, PriorOwner boolean, LastPaymentDate timestamp, LastPaymentAmount numeric(19,4),
+               TAcctID integer, TAcctName varchar, PostingCodeID integer, PostingCode varchar,
+               Late90 numeric(19,4), Late60 numeric(19,4), Late30 numeric(19,4), "current" numeric(19,4), Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_combined(p_clientid, d90a, d90b, d60a, d60b, d30a, d30b, d0a, d0b, p_asof, 1, 1, 0, NULL, false) $$;
+
+-- The same of the chosen posting codes.
+CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesByRangeTAcctCombinedPC(p_clientid integer, d90a timestamp, d90b timestamp, d60a timestamp, d60b timestamp, d30a timestamp, d30b timestamp, d0a timestamp, d0b timestamp, p_asof timestamp, p_lastpayment integer, p_pcids text)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, GroupID integer, PriorOwner boolean, LastPaymentDate timestamp, LastPaymentAmount numeric(19,4),
+               TAcctID integer, TAcctName varchar, PostingCodeID integer, PostingCode varchar,
+               Late90 numeric(19,4), Late60 numeric(19,4), Late30 numeric(19,4), "current" numeric(19,4), Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_combined(p_clientid, d90a, d90b, d60a, d60b, d30a, d30b, d0a, d0b, p_asof, 1, 1, 0, p_pcids, false) $$;
+
+-- The same for one cost center.
+CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesByRangeTAcctCombinedPCCC(p_clientid integer, d90a timestamp, d90b timestamp, d60a timestamp, d60b timestamp, d30a timestamp, d30b timestamp, d0a timestamp, d0b timestamp, p_asof timestamp, p_lastpayment integer, p_pcids text, p_cc integer)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, GroupID integer, PriorOwner boolean, LastPaymentDate timestamp, LastPaymentAmount numeric(19,4),
+               TAcctID integer, TAcctName varchar, PostingCodeID integer, PostingCode varchar,
+               Late90 numeric(19,4), Late60 numeric(19,4), Late30 numeric(19,4), "current" numeric(19,4), Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_combined(p_clientid, d90a, d90b, d60a, d60b, d30a, d30b, d0a, d0b, p_asof, 1, 1, p_cc, p_pcids, false) $$;
+
+-- The same for one cost center, all posting codes.
+CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesByRangeTAcctCombinedSingleCC(p_clientid integer, d90a timestamp, d90b timestamp, d60a timestamp, d60b timestamp, d30a timestamp, d30b timestamp, d0a timestamp, d0b timestamp, p_asof timestamp, p_flag integer, p_cc integer)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, GroupID integer, PriorOwner boolean, LastPaymentDate timestamp, LastPaymentAmount numeric(19,4),
+               TAcctID integer, TAcctName varchar, PostingCodeID integer, PostingCode varchar,
+               Late90 numeric(19,4), Late60 numeric(19,4), Late30 numeric(19,4), "current" numeric(19,4), Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_combined(p_clientid, d90a, d90b, d60a, d60b, d30a, d30b, d0a, d0b, p_asof, 1, 1, p_cc, NULL, false) $$;
+
+-- The open items posted in one aging range (the detail lines).
+CREATE OR REPLACE FUNCTION GetLateClientAccountBalancesByRangeDetail(p_clientid integer, p_from timestamp, p_to timestamp, p_asof timestamp)
+RETURNS TABLE (ARTransactionID integer, UnitAccountID integer, AccountNumber varchar, GroupID integer, PriorOwner boolean, TAcctID integer, TAcctName varchar,
+               PostingCodeID integer, PostingCode varchar, CostCenterID integer, PostingDate timestamp, Description varchar, Amount numeric(19,4), Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_detail(p_clientid, p_from, p_to, p_asof, 0) $$;
+
+-- The same in the posting code detail.
+CREATE OR REPLACE FUNCTION GetLateClientAccountBalancesByRangeDetailByPC(p_clientid integer, p_from timestamp, p_to timestamp, p_asof timestamp)
+RETURNS TABLE (ARTransactionID integer, UnitAccountID integer, AccountNumber varchar, GroupID integer, PriorOwner boolean, TAcctID integer, TAcctName varchar,
+               PostingCodeID integer, PostingCode varchar, CostCenterID integer, PostingDate timestamp, Description varchar, Amount numeric(19,4), Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_detail(p_clientid, p_from, p_to, p_asof, 0) $$;
+
+-- The same for one cost center.
+CREATE OR REPLACE FUNCTION GetLateClientAccountBalancesByRangeDetailCC(p_clientid integer, p_from timestamp, p_to timestamp, p_asof timestamp, p_cc integer)
+RETURNS TABLE (ARTransactionID integer, UnitAccountID integer, AccountNumber varchar, GroupID integer, PriorOwner boolean, TAcctID integer, TAcctName varchar,
+               PostingCodeID integer, PostingCode varchar, CostCenterID integer, PostingDate timestamp, Description varchar, Amount numeric(19,4), Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_detail(p_clientid, p_from, p_to, p_asof, p_cc) $$;
+
+-- The same in the transaction account detail.
+CREATE OR REPLACE FUNCTION GetLateClientAccountBalancesByRangeDetailTAcct(p_clientid integer, p_from timestamp, p_to timestamp, p_asof timestamp)
+RETURNS TABLE (ARTransactionID integer, UnitAccountID integer, AccountNumber varchar, GroupID integer, PriorOwner boolean, TAcctID integer, TAcctName varchar,
+               PostingCodeID integer, PostingCode varchar, CostCenterID integer, PostingDate timestamp, Description varchar, Amount numeric(19,4), Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_detail(p_clientid, p_from, p_to, p_asof, 0) $$;
+
+-- The same for one cost center.
+CREATE OR REPLACE FUNCTION GetLateClientAccountBalancesByRangeDetailTAcctCC(p_clientid integer, p_from timestamp, p_to timestamp, p_asof timestamp, p_cc integer)
+RETURNS TABLE (ARTransactionID integer, UnitAccountID integer, AccountNumber varchar, GroupID integer, PriorOwner boolean, TAcctID integer, TAcctName varchar,
+               PostingCodeID integer, PostingCode varchar, CostCenterID integer, PostingDate timestamp, Description varchar, Amount numeric(19,4), Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_detail(p_clientid, p_from, p_to, p_asof, p_cc) $$;
