@@ -361,3 +361,158 @@ CREATE OR REPLACE FUNCTION GetLateClientAccountBalancesByRangeDetailTAcctCC(p_cl
 RETURNS TABLE (ARTransactionID integer, UnitAccountID integer, AccountNumber varchar, GroupID integer, PriorOwner boolean, TAcctID integer, TAcctName varchar,
                PostingCodeID integer, PostingCode varchar, CostCenterID integer, PostingDate timestamp, Description varchar, Amount numeric(19,4), Balance numeric(19,4))
 LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_detail(p_clientid, p_from, p_to, p_asof, p_cc) $$;
+
+-- ---------------------------------------------------------------------------------------------
+-- General ledger balances. Amounts are debit-positive (debit less credit), as the ledger's loads give them.
+
+-- Each account of a client with its ledger sums: before the fiscal year (REBalance), from the fiscal
+-- year start to the end (YTDBalance), in the range (Balance, debits, credits), and at the end
+-- (EndingBalance); p_cc > 0 keeps one cost center's entries, p_bycc gives a row per cost center.
+CREATE OR REPLACE FUNCTION rep_gl_balances(p_clientid integer, p_from timestamp, p_to timestamp, p_fystart timestamp, p_cc integer, p_bycc boolean)
+RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer, AccountType varchar,
+               DebitPositive boolean, AcctCategoryID integer, CategoryName varchar, ParentID integer, DisplayOrder integer, Reserve boolean,
+               Inactive boolean, CostCenterID integer, CostCenterName varchar, CostCenterNumber integer, Balance numeric(19,4), YTDBalance numeric(19,4),
+               REBalance numeric(19,4), BeginningBalance numeric(19,4), DebitAmount numeric(19,4), CreditAmount numeric(19,4),
+               EndingBalance numeric(19,4), TransactionCount integer)
+LANGUAGE sql STABLE AS $$
+  WITH g AS (
+    SELECT g.AccountID, CASE WHEN p_bycc THEN COALESCE(g.CostCenterID, 0) END AS CostCenterID, g.PostingDate,
+           CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END AS Amt, g.Debit, g.Amount
+    FROM GeneralLedger g
+    WHERE g.ClientID = p_clientid AND NOT COALESCE(g.IsDeleted, false) AND g.PostingDate <= COALESCE(p_to, 'infinity')
+      AND (COALESCE(p_cc, 0) <= 0 OR g.CostCenterID = p_cc)),
+  s AS (
+    SELECT g.AccountID, g.CostCenterID,
+           COALESCE(sum(g.Amt) FILTER (WHERE g.PostingDate >= COALESCE(p_from, '-infinity')), 0) AS Balance,
+           COALESCE(sum(g.Amt) FILTER (WHERE g.PostingDate >= COALESCE(p_fystart, '-infinity')), 0) AS YTDBalance,
+           COALESCE(sum(g.Amt) FILTER (WHERE g.PostingDate < COALESCE(p_fystart, '-infinity')), 0) AS REBalance,
+           COALESCE(sum(g.Amt) FILTER (WHERE g.PostingDate < COALESCE(p_from, '-infinity')), 0) AS Beginning,
+           COALESCE(sum(g.Amount) FILTER (WHERE g.Debit AND g.PostingDate >= COALESCE(p_from, '-infinity')), 0) AS Debits,
+           COALESCE(sum(g.Amount) FILTER (WHERE NOT g.Debit AND g.PostingDate >= COALESCE(p_from, '-infinity')), 0) AS Credits,
+           COALESCE(sum(g.Amt), 0) AS Ending,
+           (count(*) FILTER (WHERE g.PostingDate >= COALESCE(p_from, p_fystart, '-infinity')))::integer AS Cnt
+    FROM g GROUP BY 1, 2)
+  SELECT a.AccountID, a.ClientID, a.AccountNumber::varchar, a.AccountName::varchar, a.AccountTypeID, t.AccountType::varchar, COALESCE(t.DebitPositive, true),
+         a.AcctCategoryID, ac.CategoryName::varchar, COALESCE(a.ParentID, 0), a.DisplayOrder, COALESCE(a.Reserve, false), COALESCE(a.Inactive, false),
+         COALESCE(s.CostCenterID, CASE WHEN p_bycc THEN 0 END), cc.CostCenterName::varchar, cc.CostCenterNumber,
+         COALESCE(s.Balance, 0), COALESCE(s.YTDBalance, 0), COALESCE(s.REBalance, 0), COALESCE(s.Beginning, 0), COALESCE(s.Debits, 0), COALESCE(s.Credits, 0),
+         COALESCE(s.Ending, 0), COALESCE(s.Cnt, 0)
+  FROM Accounts a LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+  LEFT JOIN AccountCategories ac ON ac.AcctCategoryID = a.AcctCategoryID
+  LEFT JOIN s ON s.AccountID = a.AccountID LEFT JOIN CostCenters cc ON cc.CostCenterID = s.CostCenterID
+  WHERE a.ClientID = p_clientid AND NOT COALESCE(a.IsDeleted, false)
+  ORDER BY t.DisplayOrder, a.DisplayOrder, a.AccountNumber, s.CostCenterID;
+$$;
+
+-- BalanceSheetReport, clsCommitments: each active account's balances at the period end (RE before the
+-- fiscal year, YTD since its start).
+CREATE OR REPLACE FUNCTION LoadReportingAccountBalances(p_clientid integer, p_periodend timestamp, p_fystart timestamp)
+RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer, AccountType varchar,
+               DebitPositive boolean, AcctCategoryID integer, CategoryName varchar, ParentID integer, DisplayOrder integer, Reserve boolean,
+               Inactive boolean, CostCenterID integer, CostCenterName varchar, CostCenterNumber integer, Balance numeric(19,4), YTDBalance numeric(19,4),
+               REBalance numeric(19,4), BeginningBalance numeric(19,4), DebitAmount numeric(19,4), CreditAmount numeric(19,4),
+               EndingBalance numeric(19,4), TransactionCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM rep_gl_balances(p_clientid, p_fystart, p_periodend, p_fystart, 0, false) b WHERE NOT b.Inactive;
+$$;
+
+-- BalanceSheetComparison: the same, with inactive accounts that still carry a balance.
+CREATE OR REPLACE FUNCTION LoadReportingAccountBalances_PlusInactivesWithNonZeroBalance(p_clientid integer, p_periodend timestamp, p_fystart timestamp)
+RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer, AccountType varchar,
+               DebitPositive boolean, AcctCategoryID integer, CategoryName varchar, ParentID integer, DisplayOrder integer, Reserve boolean,
+               Inactive boolean, CostCenterID integer, CostCenterName varchar, CostCenterNumber integer, Balance numeric(19,4), YTDBalance numeric(19,4),
+               REBalance numeric(19,4), BeginningBalance numeric(19,4), DebitAmount numeric(19,4), CreditAmount numeric(19,4),
+               EndingBalance numeric(19,4), TransactionCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM rep_gl_balances(p_clientid, p_fystart, p_periodend, p_fystart, 0, false) b WHERE NOT b.Inactive OR b.EndingBalance <> 0;
+$$;
+
+-- BalanceSheetReportCC: the balances of one cost center (0: a row per cost center).
+CREATE OR REPLACE FUNCTION LoadReportingAccountBalancesByCC(p_clientid integer, p_periodend timestamp, p_fystart timestamp, p_cc integer)
+RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer, AccountType varchar,
+               DebitPositive boolean, AcctCategoryID integer, CategoryName varchar, ParentID integer, DisplayOrder integer, Reserve boolean,
+               Inactive boolean, CostCenterID integer, CostCenterName varchar, CostCenterNumber integer, Balance numeric(19,4), YTDBalance numeric(19,4),
+               REBalance numeric(19,4), BeginningBalance numeric(19,4), DebitAmount numeric(19,4), CreditAmount numeric(19,4),
+               EndingBalance numeric(19,4), TransactionCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM rep_gl_balances(p_clientid, p_fystart, p_periodend, p_fystart, p_cc, COALESCE(p_cc, 0) <= 0) b WHERE NOT b.Inactive;
+$$;
+
+-- Income statements and budget comparisons: each account's activity in a range.
+CREATE OR REPLACE FUNCTION LoadReportingAccountBalancesByRange(p_clientid integer, p_start timestamp, p_end timestamp)
+RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer, AccountType varchar,
+               DebitPositive boolean, AcctCategoryID integer, CategoryName varchar, ParentID integer, DisplayOrder integer, Reserve boolean,
+               Inactive boolean, CostCenterID integer, CostCenterName varchar, CostCenterNumber integer, Balance numeric(19,4), YTDBalance numeric(19,4),
+               REBalance numeric(19,4), BeginningBalance numeric(19,4), DebitAmount numeric(19,4), CreditAmount numeric(19,4),
+               EndingBalance numeric(19,4), TransactionCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM rep_gl_balances(p_clientid, p_start, p_end, p_start, 0, false);
+$$;
+
+-- The same for one cost center.
+CREATE OR REPLACE FUNCTION LoadReportingAccountBalancesByRangeCC(p_clientid integer, p_start timestamp, p_end timestamp, p_cc integer)
+RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer, AccountType varchar,
+               DebitPositive boolean, AcctCategoryID integer, CategoryName varchar, ParentID integer, DisplayOrder integer, Reserve boolean,
+               Inactive boolean, CostCenterID integer, CostCenterName varchar, CostCenterNumber integer, Balance numeric(19,4), YTDBalance numeric(19,4),
+               REBalance numeric(19,4), BeginningBalance numeric(19,4), DebitAmount numeric(19,4), CreditAmount numeric(19,4),
+               EndingBalance numeric(19,4), TransactionCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM rep_gl_balances(p_clientid, p_start, p_end, p_start, p_cc, false);
+$$;
+
+-- IncomeStatement, IncomeStatementTrendByPeriodCC: each account's activity in a range by cost center
+-- (one cost center when given).
+CREATE OR REPLACE FUNCTION LoadReportingCCAccountBalancesByRange(p_clientid integer, p_start timestamp, p_end timestamp, p_cc integer DEFAULT 0)
+RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer, AccountType varchar,
+               DebitPositive boolean, AcctCategoryID integer, CategoryName varchar, ParentID integer, DisplayOrder integer, Reserve boolean,
+               Inactive boolean, CostCenterID integer, CostCenterName varchar, CostCenterNumber integer, Balance numeric(19,4), YTDBalance numeric(19,4),
+               REBalance numeric(19,4), BeginningBalance numeric(19,4), DebitAmount numeric(19,4), CreditAmount numeric(19,4),
+               EndingBalance numeric(19,4), TransactionCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM rep_gl_balances(p_clientid, p_start, p_end, p_start, p_cc, true) b WHERE b.TransactionCount > 0;
+$$;
+
+-- GLTrialBalanceReport: each account's balance at the range start, since the fiscal year start up to
+-- the range start, its debits and credits in the range, and its balance at the range end.
+CREATE OR REPLACE FUNCTION GetGLTrialBalanceData(p_clientid integer, p_start timestamp, p_end timestamp, p_fystart timestamp)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer, AccountType varchar, ParentID integer,
+               BeginBalanceAmount numeric(19,4), FYBeginBalanceAmount numeric(19,4), DebitAmount numeric(19,4), CreditAmount numeric(19,4),
+               CurrentAmount numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT b.AccountID, b.AccountNumber, b.AccountName, b.AccountTypeID, b.AccountType, b.ParentID, b.BeginningBalance,
+         b.BeginningBalance - COALESCE((SELECT sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END) FROM GeneralLedger g
+                                        WHERE g.AccountID = b.AccountID AND NOT COALESCE(g.IsDeleted, false) AND g.PostingDate < p_fystart), 0),
+         b.DebitAmount, b.CreditAmount, b.EndingBalance
+  FROM rep_gl_balances(p_clientid, p_start, p_end, p_fystart, 0, false) b;
+$$;
+
+-- The net of the income and expense accounts before a fiscal year start (what the year closes into
+-- retained earnings): operating accounts, and reserve accounts.
+CREATE OR REPLACE FUNCTION rep_retained_earnings(p_clientid integer, p_fystart timestamp, p_reserve boolean)
+RETURNS numeric LANGUAGE sql STABLE AS $$
+  SELECT COALESCE(sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END), 0)
+  FROM GeneralLedger g JOIN Accounts a ON a.AccountID = g.AccountID JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+  WHERE g.ClientID = p_clientid AND NOT COALESCE(g.IsDeleted, false) AND g.PostingDate < p_fystart
+    AND t.AccountType IN ('Income', 'Expense') AND COALESCE(a.Reserve, false) = p_reserve;
+$$;
+
+CREATE OR REPLACE FUNCTION GetRetainedEarningsAmount(p_clientid integer, p_fystart timestamp)
+RETURNS TABLE (Amount numeric) LANGUAGE sql STABLE AS $$ SELECT rep_retained_earnings(p_clientid, p_fystart, false) $$;
+
+CREATE OR REPLACE FUNCTION GetReserveRetainedEarningsAmount(p_clientid integer, p_fystart timestamp)
+RETURNS TABLE (Amount numeric) LANGUAGE sql STABLE AS $$ SELECT rep_retained_earnings(p_clientid, p_fystart, true) $$;
+
+-- The AR aging reports: the client's posting codes, and its groups of homes.
+CREATE OR REPLACE FUNCTION LoadReportingPostingCodes(p_clientid integer)
+RETURNS TABLE (PostingCodeID integer, PostingCode varchar, LineItemDescription varchar, Type integer, TAcctID integer, CostCenterID integer, Precedence integer)
+LANGUAGE sql STABLE AS $$
+  SELECT p.PostingCodeID, p.PostingCode::varchar, p.LineItemDescription::varchar, p.Type, p.TAcctID, p.CostCenterID, p.Precedence
+  FROM PostingCodes p WHERE p.ClientID = p_clientid AND NOT COALESCE(p.IsDeleted, false) ORDER BY p.Precedence, p.PostingCode;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadAllRentalGroupsFromClientIDForReports(p_clientid integer)
+RETURNS TABLE (GroupID integer, ClientID integer, GroupName varchar, GroupCode varchar, CostCenterID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT g.GroupID, g.ClientID, g.GroupName::varchar, g.GroupCode::varchar, g.CostCenterID
+  FROM Groups g WHERE g.ClientID = p_clientid AND NOT COALESCE(g.IsDeleted, false) ORDER BY g.GroupName;
+$$;
