@@ -516,3 +516,121 @@ LANGUAGE sql STABLE AS $$
   SELECT g.GroupID, g.ClientID, g.GroupName::varchar, g.GroupCode::varchar, g.CostCenterID
   FROM Groups g WHERE g.ClientID = p_clientid AND NOT COALESCE(g.IsDeleted, false) ORDER BY g.GroupName;
 $$;
+
+-- ---------------------------------------------------------------------------------------------
+-- Budgets: a budget's lines (an account and cost center) hold amounts by month of the fiscal year
+-- (Month 0 to 11); the reports take the client's approved budget of a fiscal year.
+
+CREATE OR REPLACE FUNCTION rep_budget_amounts(p_clientid integer, p_year integer, p_from integer, p_to integer, p_cc integer, p_budgetid integer DEFAULT 0)
+RETURNS TABLE (AccountID integer, CostCenterID integer, BudgetedAmount numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT l.AccountID, COALESCE(l.CostCenterID, 0), COALESCE(sum(i.Amount) FILTER (WHERE i.Month BETWEEN COALESCE(p_from, 0) AND COALESCE(p_to, 11)), 0)
+  FROM Budgets b JOIN BudgetLines l ON l.BudgetID = b.BudgetID AND NOT COALESCE(l.IsDeleted, false)
+  LEFT JOIN BudgetItems i ON i.BudgetLineID = l.BudgetLineID AND NOT COALESCE(i.IsDeleted, false)
+  WHERE NOT COALESCE(b.IsDeleted, false)
+    AND CASE WHEN COALESCE(p_budgetid, 0) > 0 THEN b.BudgetID = p_budgetid ELSE b.ClientID = p_clientid AND b.Year = p_year AND COALESCE(b.Approved, false) END
+    AND (COALESCE(p_cc, 0) <= 0 OR l.CostCenterID = p_cc)
+  GROUP BY 1, 2;
+$$;
+
+-- Budget comparisons: how many approved budgets the client has for a fiscal year.
+CREATE OR REPLACE FUNCTION CheckForApprovedBudget(p_clientid integer, p_year integer)
+RETURNS TABLE (BudgetCount integer) LANGUAGE sql STABLE AS $$
+  SELECT count(*)::integer FROM Budgets b WHERE b.ClientID = p_clientid AND b.Year = p_year AND COALESCE(b.Approved, false) AND NOT COALESCE(b.IsDeleted, false)
+$$;
+
+-- Each account's budgeted amount over fiscal months p_from..p_to of the approved budget.
+CREATE OR REPLACE FUNCTION LoadReportingAccountBudgetedByRange(p_clientid integer, p_year integer, p_from integer, p_to integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, BudgetedAmount numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.AccountNumber::varchar, a.AccountName::varchar, t.AccountType::varchar, COALESCE(a.ParentID, 0), sum(b.BudgetedAmount)
+  FROM rep_budget_amounts(p_clientid, p_year, p_from, p_to, 0) b JOIN Accounts a ON a.AccountID = b.AccountID
+  LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+  GROUP BY 1, 2, 3, 4, 5 ORDER BY a.AccountNumber;
+$$;
+
+CREATE OR REPLACE FUNCTION LoadReportingAccountBudgetedByRangeCC(p_clientid integer, p_year integer, p_from integer, p_to integer, p_cc integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, CostCenterID integer, BudgetedAmount numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.AccountNumber::varchar, a.AccountName::varchar, t.AccountType::varchar, COALESCE(a.ParentID, 0), p_cc, sum(b.BudgetedAmount)
+  FROM rep_budget_amounts(p_clientid, p_year, p_from, p_to, p_cc) b JOIN Accounts a ON a.AccountID = b.AccountID
+  LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+  GROUP BY 1, 2, 3, 4, 5 ORDER BY a.AccountNumber;
+$$;
+
+-- Each account's budget for the whole fiscal year.
+CREATE OR REPLACE FUNCTION LoadReportingAnnualBudget(p_clientid integer, p_year integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, BudgetedAmount numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM LoadReportingAccountBudgetedByRange(p_clientid, p_year, 0, 11) $$;
+
+CREATE OR REPLACE FUNCTION LoadReportingAnnualBudgetCC(p_clientid integer, p_year integer, p_cc integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, CostCenterID integer, BudgetedAmount numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM LoadReportingAccountBudgetedByRangeCC(p_clientid, p_year, 0, 11, p_cc) $$;
+
+-- BudgetActualComparison: the first day of a budget's fiscal year.
+CREATE OR REPLACE FUNCTION GetFYStartDateFromBudgetID(p_budgetid integer)
+RETURNS TABLE (FYStartDate timestamp) LANGUAGE sql STABLE AS $$
+  SELECT make_date(b.Year, COALESCE(NULLIF(c.FYStartMonth, 0), 1), 1)::timestamp FROM Budgets b JOIN Clients c ON c.ClientID = b.ClientID WHERE b.BudgetID = p_budgetid
+$$;
+
+-- BudgetActualComparison: a budget's annual amount by account.
+CREATE OR REPLACE FUNCTION RPT_LoadBudgetDetail(p_budgetid integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, DisplayOrder integer, BudgetedAmount numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.AccountNumber::varchar, a.AccountName::varchar, t.AccountType::varchar, COALESCE(a.ParentID, 0), a.DisplayOrder, sum(b.BudgetedAmount)
+  FROM rep_budget_amounts(NULL, NULL, 0, 11, 0, p_budgetid) b JOIN Accounts a ON a.AccountID = b.AccountID
+  LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+  GROUP BY 1, 2, 3, 4, 5, 6 ORDER BY a.AccountNumber;
+$$;
+
+-- AnnualBudgetReport: the client's income and expense accounts, the cost centers its budget of a year
+-- uses, and each account's annual budget of a year (overall, or of one cost center).
+CREATE OR REPLACE FUNCTION RPT_LoadClientAccounts(p_clientid integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, DisplayName varchar, AccountType varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.AccountNumber::varchar, (a.AccountNumber || ' ' || a.AccountName)::varchar, t.AccountType::varchar
+  FROM Accounts a JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+  WHERE a.ClientID = p_clientid AND NOT COALESCE(a.IsDeleted, false) AND t.AccountType IN ('Income', 'Expense', 'Reserve Income', 'Reserve Expense')
+  ORDER BY t.DisplayOrder, a.DisplayOrder, a.AccountNumber;
+$$;
+
+CREATE OR REPLACE FUNCTION RPT_AnnualBudgetReportClientCostCenters(p_clientid integer, p_year integer)
+RETURNS TABLE (CostCenterID integer, CostCenterName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT DISTINCT b.CostCenterID, cc.CostCenterName::varchar FROM rep_budget_amounts(p_clientid, p_year, 0, 11, 0) b
+  LEFT JOIN CostCenters cc ON cc.CostCenterID = b.CostCenterID ORDER BY 1;
+$$;
+
+CREATE OR REPLACE FUNCTION RPT_AnnualBudgetReport(p_clientid integer, p_year integer, p_budgetid integer)
+RETURNS TABLE (AccountID integer, CostCenterID integer, AnnualAmount numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT b.AccountID, 0, sum(b.BudgetedAmount) FROM rep_budget_amounts(p_clientid, p_year, 0, 11, 0, p_budgetid) b GROUP BY 1 ORDER BY 1;
+$$;
+
+CREATE OR REPLACE FUNCTION RPT_AnnualBudgetReportCC(p_clientid integer, p_year integer, p_cc integer, p_budgetid integer)
+RETURNS TABLE (AccountID integer, CostCenterID integer, AnnualAmount numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT b.AccountID, b.CostCenterID, sum(b.BudgetedAmount) FROM rep_budget_amounts(p_clientid, p_year, 0, 11, 0, p_budgetid) b
+  WHERE b.CostCenterID = COALESCE(p_cc, 0) GROUP BY 1, 2 ORDER BY 1;
+$$;
+
+-- BudgetComparisonTwelveMonths, the custom report data: the client's chart of accounts, an account's
+-- balance at a date, and its budget of a fiscal year.
+CREATE OR REPLACE FUNCTION GetBudgetReportAccountList(p_clientid integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, DisplayOrder integer)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.AccountNumber::varchar, a.AccountName::varchar, t.AccountType::varchar, COALESCE(a.ParentID, 0), a.DisplayOrder
+  FROM Accounts a LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+  WHERE a.ClientID = p_clientid AND NOT COALESCE(a.IsDeleted, false) ORDER BY a.AccountNumber;
+$$;
+
+CREATE OR REPLACE FUNCTION GetAccountBalanceByDate(p_clientid integer, p_accountid integer, p_date timestamp)
+RETURNS TABLE (Balance numeric) LANGUAGE sql STABLE AS $$
+  SELECT COALESCE(sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END), 0) FROM GeneralLedger g
+  WHERE g.ClientID = p_clientid AND g.AccountID = p_accountid AND g.PostingDate <= p_date AND NOT COALESCE(g.IsDeleted, false)
+$$;
+
+CREATE OR REPLACE FUNCTION PriorYearEstBalance(p_clientid integer, p_accountid integer, p_year integer)
+RETURNS TABLE (Balance numeric) LANGUAGE sql STABLE AS $$
+  SELECT COALESCE(sum(b.BudgetedAmount), 0) FROM rep_budget_amounts(p_clientid, p_year, 0, 11, 0) b WHERE b.AccountID = p_accountid
+$$;
