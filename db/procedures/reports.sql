@@ -634,3 +634,174 @@ CREATE OR REPLACE FUNCTION PriorYearEstBalance(p_clientid integer, p_accountid i
 RETURNS TABLE (Balance numeric) LANGUAGE sql STABLE AS $$
   SELECT COALESCE(sum(b.BudgetedAmount), 0) FROM rep_budget_amounts(p_clientid, p_year, 0, 11, 0) b WHERE b.AccountID = p_accountid
 $$;
+
+-- ---------------------------------------------------------------------------------------------
+-- Checks, AP and bank reports. A check is a Payments row; what it paid is in AppliedPaymentsAP (one
+-- row per invoice line), its invoices linked through LinkInvoiceToPayment.
+
+-- The lines each payment of a client paid in a date range (one account, or all with 0).
+CREATE OR REPLACE FUNCTION rep_check_lines(p_clientid integer, p_accountid integer, p_start timestamp, p_end timestamp)
+RETURNS TABLE (PaymentID integer, AccountID integer, AccountNumber varchar, AccountName varchar, CheckNumber varchar, CheckNumberSeries integer,
+               PaymentDate timestamp, PayeeName varchar, TotalAmount numeric(19,4), Voided boolean, VoidDate timestamp, Memo varchar,
+               InvoiceID integer, InvoiceNumber varchar, InvoiceAmount numeric(19,4), LineItemID integer, Description varchar, AppliedAmount numeric(19,4),
+               ExpenseAccountID integer, ExpenseAccountNumber varchar, ExpenseAccountName varchar, VendorCredit boolean, CostCenterID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT p.PaymentID, p.PaymentGLAccountID, a.AccountNumber::varchar, a.AccountName::varchar, p.CheckNumber::varchar, p.CheckNumberSeries,
+         p.PaymentDate, COALESCE(NULLIF(p.PayeeName, ''), ap_payeename(p.PayeeType, p.PayeeID))::varchar, p.Amount, p.Voided, p.VoidDate, p.Memo::varchar,
+         i.InvoiceID, i.InvoiceNumber::varchar, i.Amount, li.LineItemID, COALESCE(li.Description, p.Memo)::varchar, COALESCE(ap.Amount, p.Amount),
+         li.ExpenseGLAccountID, ea.AccountNumber::varchar, ea.AccountName::varchar, COALESCE(li.VendorCredit, false), COALESCE(ap.CostCenterID, p.PaymentCCID)
+  FROM Payments p LEFT JOIN Accounts a ON a.AccountID = p.PaymentGLAccountID
+  LEFT JOIN AppliedPaymentsAP ap ON ap.PaymentID = p.PaymentID AND NOT COALESCE(ap.IsDeleted, false)
+  LEFT JOIN Invoices i ON i.InvoiceID = ap.InvoiceID LEFT JOIN InvoiceLineItems li ON li.LineItemID = ap.LineItemID
+  LEFT JOIN Accounts ea ON ea.AccountID = li.ExpenseGLAccountID
+  WHERE p.ClientID = p_clientid AND NOT COALESCE(p.IsDeleted, false) AND (COALESCE(p_accountid, 0) <= 0 OR p.PaymentGLAccountID = p_accountid)
+    AND p.PaymentDate BETWEEN COALESCE(p_start, '-infinity') AND COALESCE(p_end, 'infinity')
+  ORDER BY a.AccountNumber, p.CheckNumberSeries, NULLIF(regexp_replace(p.CheckNumber, '\D', '', 'g'), '')::bigint, p.PaymentID, i.InvoiceNumber, li.LineItemID;
+$$;
+
+-- CheckRegisterReport: the checks of a bank account in a range, with what each paid.
+CREATE OR REPLACE FUNCTION GetCheckRegisterDetails(p_clientid integer, p_accountid integer, p_start timestamp, p_end timestamp)
+RETURNS TABLE (PaymentID integer, AccountID integer, AccountNumber varchar, AccountName varchar, CheckNumber varchar, CheckNumberSeries integer,
+               PaymentDate timestamp, PayeeName varchar, TotalAmount numeric(19,4), Voided boolean, VoidDate timestamp, Memo varchar,
+               InvoiceID integer, InvoiceNumber varchar, InvoiceAmount numeric(19,4), LineItemID integer, Description varchar, AppliedAmount numeric(19,4),
+               ExpenseAccountID integer, ExpenseAccountNumber varchar, ExpenseAccountName varchar, VendorCredit boolean, CostCenterID integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_check_lines(p_clientid, p_accountid, p_start, p_end) $$;
+
+-- FullCheckRegisterReport: the same for all the client's bank accounts.
+CREATE OR REPLACE FUNCTION GetFullCheckRegisterDetails(p_clientid integer, p_start timestamp, p_end timestamp)
+RETURNS TABLE (PaymentID integer, AccountID integer, AccountNumber varchar, AccountName varchar, CheckNumber varchar, CheckNumberSeries integer,
+               PaymentDate timestamp, PayeeName varchar, TotalAmount numeric(19,4), Voided boolean, VoidDate timestamp, Memo varchar,
+               InvoiceID integer, InvoiceNumber varchar, InvoiceAmount numeric(19,4), LineItemID integer, Description varchar, AppliedAmount numeric(19,4),
+               ExpenseAccountID integer, ExpenseAccountNumber varchar, ExpenseAccountName varchar, VendorCredit boolean, CostCenterID integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_check_lines(p_clientid, 0, p_start, p_end) $$;
+
+CREATE OR REPLACE FUNCTION GetFullCheckRegisterDetailsForSingleAccount(p_clientid integer, p_accountid integer, p_start timestamp, p_end timestamp)
+RETURNS TABLE (PaymentID integer, AccountID integer, AccountNumber varchar, AccountName varchar, CheckNumber varchar, CheckNumberSeries integer,
+               PaymentDate timestamp, PayeeName varchar, TotalAmount numeric(19,4), Voided boolean, VoidDate timestamp, Memo varchar,
+               InvoiceID integer, InvoiceNumber varchar, InvoiceAmount numeric(19,4), LineItemID integer, Description varchar, AppliedAmount numeric(19,4),
+               ExpenseAccountID integer, ExpenseAccountNumber varchar, ExpenseAccountName varchar, VendorCredit boolean, CostCenterID integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_check_lines(p_clientid, p_accountid, p_start, p_end) $$;
+
+-- The invoice summaries under each check (the extended register, AP distribution).
+CREATE OR REPLACE FUNCTION RPT_CheckRegisterExtendedDetails(p_clientid integer, p_start timestamp, p_end timestamp)
+RETURNS TABLE (PaymentID integer, AccountID integer, AccountNumber varchar, AccountName varchar, CheckNumber varchar, CheckNumberSeries integer,
+               PaymentDate timestamp, PayeeName varchar, TotalAmount numeric(19,4), Voided boolean, VoidDate timestamp, Memo varchar,
+               InvoiceID integer, InvoiceNumber varchar, InvoiceAmount numeric(19,4), LineItemID integer, Description varchar, AppliedAmount numeric(19,4),
+               ExpenseAccountID integer, ExpenseAccountNumber varchar, ExpenseAccountName varchar, VendorCredit boolean, CostCenterID integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_check_lines(p_clientid, 0, p_start, p_end) l WHERE l.InvoiceID IS NOT NULL $$;
+
+CREATE OR REPLACE FUNCTION RPT_CheckRegisterExtendedDetailsForSingleAccount(p_clientid integer, p_accountid integer, p_start timestamp, p_end timestamp)
+RETURNS TABLE (PaymentID integer, AccountID integer, AccountNumber varchar, AccountName varchar, CheckNumber varchar, CheckNumberSeries integer,
+               PaymentDate timestamp, PayeeName varchar, TotalAmount numeric(19,4), Voided boolean, VoidDate timestamp, Memo varchar,
+               InvoiceID integer, InvoiceNumber varchar, InvoiceAmount numeric(19,4), LineItemID integer, Description varchar, AppliedAmount numeric(19,4),
+               ExpenseAccountID integer, ExpenseAccountNumber varchar, ExpenseAccountName varchar, VendorCredit boolean, CostCenterID integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_check_lines(p_clientid, p_accountid, p_start, p_end) l WHERE l.InvoiceID IS NOT NULL $$;
+
+-- The documents of the invoices paid in a range (ItemType 0: an invoice), and the check images of
+-- their payments.
+CREATE OR REPLACE FUNCTION RPT_CheckRegisterDocumentDetails(p_clientid integer, p_start timestamp, p_end timestamp, p_accountid integer DEFAULT 0)
+RETURNS SETOF Documents LANGUAGE sql STABLE AS $$
+  SELECT d.* FROM Documents d
+  WHERE d.ItemType = 0 AND NOT COALESCE(d.IsDeleted, false)
+    AND d.ItemID IN (SELECT l.InvoiceID FROM rep_check_lines(p_clientid, p_accountid, p_start, p_end) l WHERE NOT l.Voided)
+  ORDER BY d.ItemID, d.DisplayOrder, d.DocumentID;
+$$;
+
+CREATE OR REPLACE FUNCTION RPT_CheckRegisterPaymentImages(p_clientid integer, p_start timestamp, p_end timestamp, p_accountid integer DEFAULT 0)
+RETURNS TABLE (PaymentImageID integer, PaymentID integer, InvoiceID integer, PageNumber integer, Image bytea, IsVoid boolean, DateCreated timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT DISTINCT ON (pi.PaymentImageID, l.InvoiceID) pi.PaymentImageID, pi.PaymentID, l.InvoiceID, pi.PageNumber, pi.Image, pi.IsVoid, pi.DateCreated
+  FROM PaymentImages pi JOIN rep_check_lines(p_clientid, p_accountid, p_start, p_end) l ON l.PaymentID = pi.PaymentID
+  WHERE l.InvoiceID IS NOT NULL AND NOT COALESCE(pi.IsVoid, false)
+  ORDER BY pi.PaymentImageID, l.InvoiceID;
+$$;
+
+-- APDistributionReport: the invoice lines coded to an expense account and posted in a range, with
+-- what is unpaid of them and the check that paid them.
+CREATE OR REPLACE FUNCTION GetAPDistributionReportData(p_clientid integer, p_start timestamp, p_end timestamp, p_accountid integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, InvoiceID integer, InvoiceNumber varchar, Payee varchar, PostingDate timestamp,
+               Description varchar, LineItemAmount numeric(19,4), UnpaidAmount numeric(19,4), CheckNumber varchar, CheckDate timestamp, CostCenterID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.AccountNumber::varchar, a.AccountName::varchar, i.InvoiceID, i.InvoiceNumber::varchar, ap_payeename(i.PayeeType, i.PayeeID),
+         COALESCE(li.PostingDate, i.PostingDate, i.InvoiceDate), li.Description::varchar, li.Amount,
+         li.Amount - COALESCE((SELECT sum(x.Amount) FROM AppliedPaymentsAP x JOIN Payments p ON p.PaymentID = x.PaymentID
+                               WHERE x.LineItemID = li.LineItemID AND NOT COALESCE(x.IsDeleted, false) AND NOT p.Voided AND NOT p.IsDeleted), 0),
+         pay.CheckNumber::varchar, pay.PaymentDate, li.CostCenterID
+  FROM InvoiceLineItems li JOIN Invoices i ON i.InvoiceID = li.InvoiceID JOIN Accounts a ON a.AccountID = li.ExpenseGLAccountID
+  LEFT JOIN LATERAL (SELECT p.CheckNumber, p.PaymentDate FROM AppliedPaymentsAP x JOIN Payments p ON p.PaymentID = x.PaymentID
+                     WHERE x.LineItemID = li.LineItemID AND NOT COALESCE(x.IsDeleted, false) AND NOT p.Voided AND NOT p.IsDeleted
+                     ORDER BY p.PaymentDate DESC, p.PaymentID DESC LIMIT 1) pay ON true
+  WHERE i.ClientID = p_clientid AND li.ExpenseGLAccountID = p_accountid AND NOT COALESCE(i.IsDeleted, false) AND NOT COALESCE(li.IsDeleted, false)
+    AND NOT COALESCE(i.Voided, false) AND COALESCE(li.PostingDate, i.PostingDate, i.InvoiceDate) BETWEEN COALESCE(p_start, '-infinity') AND COALESCE(p_end, 'infinity')
+  ORDER BY 7, i.InvoiceNumber, li.LineItemID;
+$$;
+
+-- APDistributionReclassReport: the same lines, for reclassing them to other accounts.
+CREATE OR REPLACE FUNCTION GetAPDistributionReclassReportData(p_clientid integer, p_start timestamp, p_end timestamp, p_accountid integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, InvoiceID integer, InvoiceNumber varchar, Payee varchar, PostingDate timestamp,
+               Description varchar, LineItemAmount numeric(19,4), UnpaidAmount numeric(19,4), CheckNumber varchar, CheckDate timestamp, CostCenterID integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM GetAPDistributionReportData(p_clientid, p_start, p_end, p_accountid) $$;
+
+-- APAgingReport: each line of the client's bills open at the report date, with what was paid of it
+-- by then and its days late counted from the chosen date (0 due, 1 invoice, 2 posting, 3 ready to pay).
+CREATE OR REPLACE FUNCTION GetAPAgingReportData(p_clientid integer, p_enddate timestamp, p_datetype integer)
+RETURNS TABLE (InvoiceID integer, InvoiceNumber varchar, PayeeName varchar, InvoiceDate timestamp, DueDate timestamp, Description varchar, ExpenseGLAccount varchar,
+               Amount numeric(19,4), AmountPaid numeric(19,4), VendorCredit boolean, Voided boolean, VoidDate timestamp, DaysLate integer, CostCenterID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT x.* FROM (
+    SELECT i.InvoiceID, i.InvoiceNumber::varchar AS InvoiceNumber, ap_payeename(i.PayeeType, i.PayeeID) AS PayeeName, i.InvoiceDate, i.DueDate, li.Description::varchar,
+           (a.AccountNumber || ' ' || a.AccountName)::varchar, li.Amount AS Amount,
+           COALESCE((SELECT sum(x.Amount) FROM AppliedPaymentsAP x JOIN Payments p ON p.PaymentID = x.PaymentID
+                     WHERE x.LineItemID = li.LineItemID AND NOT COALESCE(x.IsDeleted, false) AND NOT p.Voided AND NOT p.IsDeleted
+                       AND p.PaymentDate <= p_enddate), 0) AS Paid,
+           COALESCE(li.VendorCredit, false), COALESCE(i.Voided, false), i.VoidDate,
+           (p_enddate::date - (CASE p_datetype WHEN 1 THEN i.InvoiceDate WHEN 2 THEN COALESCE(i.PostingDate, i.InvoiceDate)
+                                                WHEN 3 THEN COALESCE(i.ReadyToPayDate, i.DueDate) ELSE COALESCE(i.DueDate, i.InvoiceDate) END)::date)::integer,
+           li.CostCenterID
+    FROM Invoices i JOIN InvoiceLineItems li ON li.InvoiceID = i.InvoiceID AND NOT COALESCE(li.IsDeleted, false)
+    LEFT JOIN Accounts a ON a.AccountID = li.ExpenseGLAccountID
+    WHERE i.ClientID = p_clientid AND NOT COALESCE(i.IsDeleted, false) AND COALESCE(i.InvoiceDate, i.DateCreated) <= p_enddate
+      AND NOT (COALESCE(i.Voided, false) AND COALESCE(i.VoidDate, '-infinity') <= p_enddate)) x
+  WHERE x.Amount - x.Paid <> 0
+  ORDER BY x.PayeeName, x.InvoiceNumber;
+$$;
+
+-- BankBalanceSummaryByCostCenter: a bank account's balance at a date by cost center.
+CREATE OR REPLACE FUNCTION GetBankBalanceReportData(p_accountid integer, p_enddate timestamp)
+RETURNS TABLE (LegalName varchar, AccountID integer, AccountNumber varchar, AccountName varchar, CostCenterID integer, CostCenterName varchar,
+               CostCenterNumber integer, Description varchar, Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT COALESCE(NULLIF(c.LegalName, ''), c.ClientName)::varchar, a.AccountID, a.AccountNumber::varchar, a.AccountName::varchar, COALESCE(g.CostCenterID, 0),
+         cc.CostCenterName::varchar, cc.CostCenterNumber, cc.Description::varchar, sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END)
+  FROM Accounts a JOIN Clients c ON c.ClientID = a.ClientID
+  JOIN GeneralLedger g ON g.AccountID = a.AccountID AND NOT COALESCE(g.IsDeleted, false) AND g.PostingDate <= p_enddate
+  LEFT JOIN CostCenters cc ON cc.CostCenterID = g.CostCenterID
+  WHERE a.AccountID = p_accountid
+  GROUP BY 1, 2, 3, 4, 5, 6, 7, 8 ORDER BY cc.CostCenterNumber, 5;
+$$;
+
+-- BankReconciliationsReport: the latest saved reconciliation report (ReportType 6; 393 the
+-- outstanding-only one) of each statement date of a bank account in a range, and a report's documents
+-- (ItemType 529: a reconciliation report).
+CREATE OR REPLACE FUNCTION GetLatestReconciliationReport(p_accountid integer, p_start timestamp, p_end timestamp)
+RETURNS TABLE (ReportID integer, ReportDate timestamp, HTML varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT DISTINCT ON (r.ReportDate::date) r.ReportID, r.ReportDate, r.HTML::varchar FROM Reports r
+  WHERE r.RefID = p_accountid AND r.ReportType = 6 AND NOT COALESCE(r.IsDeleted, false)
+    AND r.ReportDate BETWEEN COALESCE(p_start, '-infinity') AND COALESCE(p_end, 'infinity')
+  ORDER BY r.ReportDate::date, r.ReportID DESC;
+$$;
+
+CREATE OR REPLACE FUNCTION GetLatestReconciliationReportOutstandingOnly(p_accountid integer, p_start timestamp, p_end timestamp)
+RETURNS TABLE (ReportID integer, ReportDate timestamp, HTML varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT DISTINCT ON (r.ReportDate::date) r.ReportID, r.ReportDate, r.HTML::varchar FROM Reports r
+  WHERE r.RefID = p_accountid AND r.ReportType = 393 AND NOT COALESCE(r.IsDeleted, false)
+    AND r.ReportDate BETWEEN COALESCE(p_start, '-infinity') AND COALESCE(p_end, 'infinity')
+  ORDER BY r.ReportDate::date, r.ReportID DESC;
+$$;
+
+CREATE OR REPLACE FUNCTION RPT_GetBankRecDocuments(p_reportid integer)
+RETURNS SETOF Documents LANGUAGE sql STABLE AS $$
+  SELECT d.* FROM Documents d WHERE d.ItemID = p_reportid AND d.ItemType = 529 AND NOT COALESCE(d.IsDeleted, false) ORDER BY d.DisplayOrder, d.DocumentID
+$$;

@@ -17,10 +17,12 @@ FROM BudgetLines l JOIN Budgets b ON b.BudgetID = l.BudgetID, generate_series(0,
 WHERE b.ClientID = 1 AND b.Year = 2026 AND b.Name = '2026 Operating Budget';
 
 INSERT INTO Invoices (ClientID, PayeeType, PayeeID, InvoiceNumber, InvoiceDate, DueDate, PostingDate, Amount, APGLAccountID, Received, ReceivedDate,
-                      APApproved, APPosted, GLTransactionID, PaymentGLAccountID, PaymentCCID, PaymentAmount, PaymentCheckNumber, PaymentDate, CreatedBy) VALUES
-  (2, 14, 2, 'BSE-1990', '2025-12-10', '2026-01-09', '2025-12-10', 180, 13, true, '2025-12-11', true, true, 1011, 10, 3, 180, '2001', '2026-01-05', 1);
+                      APApproved, APPosted, GLTransactionID, PaymentGLAccountID, PaymentCCID, PaymentAmount, PaymentCheckNumber, PaymentDate, CreatedBy)
+SELECT 2, 14, 2, 'BSE-1990', '2025-12-10', '2026-01-09', '2025-12-10', 180, 13, true, '2025-12-11', true, true, 1011, 10, 3, 180, '2001', '2026-01-05', 1
+WHERE NOT EXISTS (SELECT 1 FROM Invoices WHERE InvoiceNumber = 'BSE-1990');
 INSERT INTO InvoiceLineItems (InvoiceID, PostingDate, Description, Quantity, UnitPrice, Amount, ExpenseGLAccountID, CostCenterID, AmountApplied)
-SELECT InvoiceID, '2025-12-10', 'Repair lobby door closer', 1, 180, 180, 17, 3, 180 FROM Invoices WHERE InvoiceNumber = 'BSE-1990';
+SELECT InvoiceID, '2025-12-10', 'Repair lobby door closer', 1, 180, 180, 17, 3, 180 FROM Invoices i WHERE InvoiceNumber = 'BSE-1990'
+  AND NOT EXISTS (SELECT 1 FROM InvoiceLineItems l WHERE l.InvoiceID = i.InvoiceID);
 DELETE FROM AppliedPaymentsAP WHERE PaymentID IN (SELECT PaymentID FROM Payments WHERE ClientID = 2 AND CheckNumber = '2001');
 DELETE FROM LinkInvoiceToPayment WHERE PaymentID IN (SELECT PaymentID FROM Payments WHERE ClientID = 2 AND CheckNumber = '2001');
 DELETE FROM Payments WHERE ClientID = 2 AND CheckNumber = '2001';
@@ -34,6 +36,7 @@ SELECT p.PaymentID, i.InvoiceID, li.LineItemID, 10, 3, 180, 1012, 1
 FROM Payments p, Invoices i JOIN InvoiceLineItems li ON li.InvoiceID = i.InvoiceID
 WHERE i.InvoiceNumber = 'BSE-1990' AND p.ClientID = 2 AND p.CheckNumber = '2001';
 -- Source 1: the bill (expense against payables), Source 2: its check (payables against the bank).
+DELETE FROM GeneralLedger WHERE ClientID = 2 AND TransactionID IN (1011, 1012);
 INSERT INTO GeneralLedger (ClientID, TransactionID, AccountID, PostingDate, Source, Debit, Amount, CostCenterID, Description, CreatedBy) VALUES
   (2, 1011, 17, '2025-12-10', 1, true, 180, 3, 'Bright Spark Electric BSE-1990', 1),
   (2, 1011, 13, '2025-12-10', 1, false, 180, 3, 'Bright Spark Electric BSE-1990', 1),
