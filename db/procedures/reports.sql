@@ -805,3 +805,184 @@ CREATE OR REPLACE FUNCTION RPT_GetBankRecDocuments(p_reportid integer)
 RETURNS SETOF Documents LANGUAGE sql STABLE AS $$
   SELECT d.* FROM Documents d WHERE d.ItemID = p_reportid AND d.ItemType = 529 AND NOT COALESCE(d.IsDeleted, false) ORDER BY d.DisplayOrder, d.DocumentID
 $$;
+
+-- ---------------------------------------------------------------------------------------------
+-- Cash flow, cash and reserve statements, cash received, AR transactions, 1099s and the rest.
+
+-- The cash flow statements: a bank account's (0: every bank account of the client) balance at the
+-- start, its debits and credits in the range and its balance at the end; by cost center; by month
+-- (a row per account and month, and one for the whole range with no dates).
+CREATE OR REPLACE FUNCTION GetCashFlowAccountBalances(p_clientid integer, p_accountid integer, p_start timestamp, p_end timestamp)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, BeginningBalance numeric(19,4), DebitAmount numeric(19,4),
+               CreditAmount numeric(19,4), EndingBalance numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT b.AccountID, b.AccountNumber, b.AccountName, b.BeginningBalance, b.DebitAmount, b.CreditAmount, b.EndingBalance
+  FROM rep_gl_balances(p_clientid, p_start, p_end, p_start, 0, false) b JOIN Accounts a ON a.AccountID = b.AccountID
+  WHERE CASE WHEN COALESCE(p_accountid, 0) > 0 THEN b.AccountID = p_accountid ELSE COALESCE(a.IsBankLink, false) END;
+$$;
+
+CREATE OR REPLACE FUNCTION GetCashFlowAccountBalancesByCC(p_clientid integer, p_accountid integer, p_start timestamp, p_end timestamp, p_cc integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, CostCenterID integer, BeginningBalance numeric(19,4), DebitAmount numeric(19,4),
+               CreditAmount numeric(19,4), EndingBalance numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT b.AccountID, b.AccountNumber, b.AccountName, p_cc, b.BeginningBalance, b.DebitAmount, b.CreditAmount, b.EndingBalance
+  FROM rep_gl_balances(p_clientid, p_start, p_end, p_start, p_cc, false) b JOIN Accounts a ON a.AccountID = b.AccountID
+  WHERE CASE WHEN COALESCE(p_accountid, 0) > 0 THEN b.AccountID = p_accountid ELSE COALESCE(a.IsBankLink, false) END;
+$$;
+
+CREATE OR REPLACE FUNCTION GetCashFlowAccountBalancesByPeriod(p_clientid integer, p_accountid integer, p_start timestamp, p_end timestamp)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, StartDate timestamp, EndDate timestamp, BeginningBalance numeric(19,4),
+               NetChange numeric(19,4), EndingBalance numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  WITH periods AS (
+    SELECT s AS StartDate, s + interval '1 month' - interval '1 second' AS EndDate FROM generate_series(p_start, p_end - interval '1 second', interval '1 month') s
+    UNION ALL SELECT NULL, NULL)
+  SELECT b.AccountID, b.AccountNumber, b.AccountName, p.StartDate, p.EndDate, b.BeginningBalance, b.DebitAmount - b.CreditAmount, b.EndingBalance
+  FROM periods p CROSS JOIN LATERAL GetCashFlowAccountBalances(p_clientid, p_accountid, COALESCE(p.StartDate, p_start), COALESCE(p.EndDate, p_end)) b
+  ORDER BY b.AccountNumber, p.StartDate NULLS LAST;
+$$;
+
+-- CashStatement: a bank account's ledger entries in a range (by day), and its balance before it,
+-- handed over as two result sets.
+CREATE OR REPLACE FUNCTION RPT_CashStatement(p_accountid integer, p_start timestamp, p_end timestamp)
+RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+BEGIN
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'rpt_cashstatement_entries') THEN EXECUTE 'CLOSE rpt_cashstatement_entries'; END IF;
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'rpt_cashstatement_begin') THEN EXECUTE 'CLOSE rpt_cashstatement_begin'; END IF;
+  EXECUTE 'DECLARE rpt_cashstatement_entries CURSOR WITH HOLD FOR
+    SELECT g.GLID, g.TransactionID, date_trunc(''day'', g.PostingDate) AS PostingDate, g.Description, g.Amount, g.Debit, g.Source,
+           (SELECT p.CheckNumber FROM Payments p WHERE p.GLTransactionID = g.TransactionID AND p.PaymentGLAccountID = g.AccountID LIMIT 1) AS CheckNumber,
+           NULL::varchar AS Used
+    FROM GeneralLedger g WHERE g.AccountID = $1 AND NOT COALESCE(g.IsDeleted, false) AND g.PostingDate BETWEEN $2 AND $3
+    ORDER BY g.PostingDate, g.GLID' USING p_accountid, p_start, p_end;
+  EXECUTE 'DECLARE rpt_cashstatement_begin CURSOR WITH HOLD FOR
+    SELECT COALESCE(sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END), 0) AS BeginBalance
+    FROM GeneralLedger g WHERE g.AccountID = $1 AND NOT COALESCE(g.IsDeleted, false) AND g.PostingDate < $2' USING p_accountid, p_start;
+  RETURN NEXT 'rpt_cashstatement_entries';
+  RETURN NEXT 'rpt_cashstatement_begin';
+END $$;
+
+-- The reserve statements: each reserve account of the client with its balance at the fiscal year
+-- start, what went in (debits) and out (credits) since then, and its balance at the as-of date; and
+-- what went in and out in a period (one cost center's entries, when given).
+CREATE OR REPLACE FUNCTION rep_reserve(p_clientid integer, p_start timestamp, p_end timestamp, p_cc integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, Address1 varchar, BeginBalance numeric(19,4),
+               Allocation numeric(19,4), Disbursement numeric(19,4), Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT b.AccountID, b.AccountNumber, b.AccountName, c.BillingAddress1::varchar, b.BeginningBalance, b.DebitAmount, b.CreditAmount, b.EndingBalance
+  FROM rep_gl_balances(p_clientid, p_start, p_end, p_start, p_cc, false) b JOIN Clients c ON c.ClientID = b.ClientID
+  WHERE b.Reserve ORDER BY b.AccountNumber;
+$$;
+
+CREATE OR REPLACE FUNCTION rep_fystart(p_clientid integer, p_date timestamp) RETURNS timestamp LANGUAGE sql STABLE AS $$
+  SELECT make_date(extract(year FROM p_date)::integer - CASE WHEN extract(month FROM p_date) < m THEN 1 ELSE 0 END, m, 1)::timestamp
+  FROM (SELECT COALESCE(NULLIF(c.FYStartMonth, 0), 1) AS m FROM Clients c WHERE c.ClientID = p_clientid) x
+$$;
+
+CREATE OR REPLACE FUNCTION GetReportingReserveStatementData(p_clientid integer, p_asof timestamp)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, Address1 varchar, BeginBalance numeric(19,4),
+               YTDAllocation numeric(19,4), YTDDisbursement numeric(19,4), Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_reserve(p_clientid, rep_fystart(p_clientid, p_asof), p_asof, 0) $$;
+
+CREATE OR REPLACE FUNCTION GetReportingReserveStatementDataCC(p_clientid integer, p_asof timestamp, p_cc integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, Address1 varchar, BeginBalance numeric(19,4),
+               YTDAllocation numeric(19,4), YTDDisbursement numeric(19,4), Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_reserve(p_clientid, rep_fystart(p_clientid, p_asof), p_asof, p_cc) $$;
+
+CREATE OR REPLACE FUNCTION GetReportingReserveStatementDataByPeriod(p_clientid integer, p_start timestamp, p_end timestamp)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, Address1 varchar, PeriodAllocation numeric(19,4), PeriodDisbursement numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT r.AccountID, r.AccountNumber, r.Address1, r.Allocation, r.Disbursement FROM rep_reserve(p_clientid, p_start, p_end, 0) r $$;
+
+CREATE OR REPLACE FUNCTION GetReportingReserveStatementDataByPeriodCC(p_clientid integer, p_start timestamp, p_end timestamp, p_cc integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, Address1 varchar, PeriodAllocation numeric(19,4), PeriodDisbursement numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT r.AccountID, r.AccountNumber, r.Address1, r.Allocation, r.Disbursement FROM rep_reserve(p_clientid, p_start, p_end, p_cc) r $$;
+
+-- CashReceivedReport: the applications, in a range, of the payments deposited to a bank account, with
+-- the date of the charge each paid; and the homeowner accounts they came from.
+CREATE OR REPLACE FUNCTION REPORT_CashReceivedReport(p_accountid integer, p_start timestamp, p_end timestamp)
+RETURNS TABLE (UnitAccountID integer, PaymentID integer, ChargeID integer, ApplicationDate timestamp, ChargePostingDate timestamp, AppliedAmount numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT p.UnitAccountID, p.ARTransactionID, c.ARTransactionID, COALESCE(ap.PostingDate, p.PostingDate), c.PostingDate, ap.Amount
+  FROM AppliedPayments ap JOIN ARTransactions p ON p.ARTransactionID = ap.ARTransPaymentID JOIN ARTransactions c ON c.ARTransactionID = ap.ARTransChargeID
+  LEFT JOIN PostingCodes pc ON pc.PostingCodeID = p.PostingCodeID
+  WHERE NOT COALESCE(ap.IsDeleted, false) AND NOT COALESCE(p.IsDeleted, false) AND COALESCE(NULLIF(p.DebitAccountID, 0), pc.DebitGLAcctID) = p_accountid
+    AND COALESCE(ap.PostingDate, p.PostingDate) BETWEEN COALESCE(p_start, '-infinity') AND COALESCE(p_end, 'infinity')
+  ORDER BY p.UnitAccountID, 4;
+$$;
+
+CREATE OR REPLACE FUNCTION REPORT_CashReceivedReportUnits(p_accountid integer, p_start timestamp, p_end timestamp, p_clientid integer)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, DisplayName varchar, Address1 varchar, LotNumber integer, UnitNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.UnitAccountID, a.AccountNumber, a.DisplayName, a.Address1, a.LotNumber, a.UnitNumber FROM rep_ar_account(p_clientid, p_end) a
+  WHERE a.UnitAccountID IN (SELECT r.UnitAccountID FROM REPORT_CashReceivedReport(p_accountid, p_start, p_end) r)
+  ORDER BY a.AccountNumber;
+$$;
+
+-- ARTransactionReport: the AR transactions of one posting code in a range.
+CREATE OR REPLACE FUNCTION RPT_ARTransactionBasedReport(p_start timestamp, p_end timestamp, p_clientid integer, p_postingcodeid integer)
+RETURNS TABLE (ARTransactionID integer, UnitAccountID integer, AccountNumber varchar, DisplayName varchar, Address1 varchar, LotNumber integer,
+               UnitNumber varchar, PostingDate timestamp, Description varchar, Amount numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT t.ARTransactionID, t.UnitAccountID, a.AccountNumber, a.DisplayName, a.Address1, a.LotNumber, a.UnitNumber, t.PostingDate, t.Description::varchar, t.Amount
+  FROM ARTransactions t JOIN rep_ar_account(p_clientid, p_end) a ON a.UnitAccountID = t.UnitAccountID
+  WHERE t.ClientID = p_clientid AND t.PostingCodeID = p_postingcodeid AND NOT COALESCE(t.IsDeleted, false)
+    AND t.PostingDate BETWEEN COALESCE(p_start, '-infinity') AND COALESCE(p_end, 'infinity')
+  ORDER BY a.AccountNumber, t.PostingDate, t.ARTransactionID;
+$$;
+
+-- The bank statement service login of a bank account's bank (its lockbox code, user and password).
+CREATE OR REPLACE FUNCTION GetUBBankInfo(p_accountid integer)
+RETURNS TABLE (AccountID integer, BankID integer, LockboxCode varchar, Username varchar, Password varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, b.BankID, b.MgmtCoID::varchar, b.CABMOHUname::varchar, b.CABMOHPword::varchar
+  FROM Accounts a JOIN Banks b ON b.BankID = a.BankID WHERE a.AccountID = p_accountid
+$$;
+
+-- APIChangeLog: the changes made through the web API to a client's accounts in a range.
+CREATE OR REPLACE FUNCTION GetAPIChangeLogData(p_clientid integer, p_start timestamp, p_end timestamp)
+RETURNS TABLE (ID integer, ClientID integer, ClientName varchar, UnitAccountID integer, AccountNumber varchar, Address1 varchar, UnitNumber varchar,
+               TableName varchar, FieldName varchar, OldValue text, NewValue text, Name varchar, ChangeDate timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT l.ID, l.ClientID, c.ClientName::varchar, l.UnitAccountID, ua.AccountNumber::varchar, u.Address1::varchar, u.UnitNumber::varchar,
+         l.TableName, l.FieldName, l.OldValue, l.NewValue, l.Name, l.ChangeDate
+  FROM APIChangeLog l LEFT JOIN Clients c ON c.ClientID = l.ClientID LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = l.UnitAccountID
+  LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  WHERE (COALESCE(p_clientid, 0) <= 0 OR l.ClientID = p_clientid) AND NOT l.IsDeleted
+    AND l.ChangeDate BETWEEN COALESCE(p_start, '-infinity') AND COALESCE(p_end, 'infinity')
+  ORDER BY l.ChangeDate, l.ID;
+$$;
+
+-- ArchitecturalItem, ArchitecturalReport: the actions taken on an architectural request's steps.
+CREATE OR REPLACE FUNCTION LoadArchitecturalStepActions(p_architecturalid integer)
+RETURNS SETOF ArcStepActions LANGUAGE sql STABLE AS $$
+  SELECT * FROM ArcStepActions s WHERE s.ArcItemID = p_architecturalid AND NOT s.IsDeleted ORDER BY s.ActionDate, s.ID
+$$;
+
+-- The 1099 reports: the vendors' 1099 balance forwards in a period, and the checks paid to 1099
+-- vendors in it (with the association that paid them).
+CREATE OR REPLACE FUNCTION GetVendor1099AllBalanceForwardDetailData(p_periodend timestamp, p_periodstart timestamp)
+RETURNS TABLE (ID integer, VendorID integer, CompanyName varchar, ClientID integer, ClientName varchar, LegalName varchar, PostingDate timestamp,
+               Description text, Vendor1099Amount numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT b.ID, b.VendorID, v.CompanyName::varchar, b.ClientID, c.ClientName::varchar, c.LegalName::varchar, b.PostingDate, b.Description, b.Amount
+  FROM Vendor1099 b JOIN Vendors v ON v.VendorID = b.VendorID LEFT JOIN Clients c ON c.ClientID = b.ClientID
+  WHERE NOT b.IsDeleted AND b.PostingDate BETWEEN COALESCE(p_periodstart, '-infinity') AND COALESCE(p_periodend, 'infinity')
+  ORDER BY v.CompanyName, b.PostingDate;
+$$;
+
+CREATE OR REPLACE FUNCTION GetVendor1099BalanceForwardDetailData(p_periodend timestamp, p_periodstart timestamp)
+RETURNS TABLE (ID integer, VendorID integer, CompanyName varchar, ClientID integer, ClientName varchar, LegalName varchar, PostingDate timestamp,
+               Description text, Vendor1099Amount numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM GetVendor1099AllBalanceForwardDetailData(p_periodend, p_periodstart) $$;
+
+CREATE OR REPLACE FUNCTION GetVendor1099AllDetailData(p_treatcdasstandard boolean, p_periodend timestamp, p_periodstart timestamp)
+RETURNS TABLE (VendorID integer, CompanyName varchar, FederalTaxID varchar, EIN varchar, Requires1099 boolean, ClientID integer, ClientName varchar,
+               LegalName varchar, PaymentID integer, CheckNumber varchar, CheckAmount numeric(19,4), PaymentDate timestamp, Memo varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT v.VendorID, v.CompanyName::varchar, COALESCE(NULLIF(v.FedTaxID, ''), v.TaxID, v.EIN)::varchar, c.EIN::varchar, COALESCE(v.Requires1099, false),
+         p.ClientID, c.ClientName::varchar, c.LegalName::varchar, p.PaymentID, p.CheckNumber::varchar, p.Amount, p.PaymentDate, p.Memo::varchar
+  FROM Payments p JOIN Vendors v ON v.VendorID = p.PayeeID AND p.PayeeType = 14 LEFT JOIN Clients c ON c.ClientID = p.ClientID
+  WHERE NOT p.IsDeleted AND NOT p.Voided AND COALESCE(v.Requires1099, false)
+    AND p.PaymentDate BETWEEN COALESCE(p_periodstart, '-infinity') AND COALESCE(p_periodend, 'infinity')
+  ORDER BY v.CompanyName, c.ClientName, p.PaymentDate;
+$$;
