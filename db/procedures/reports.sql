@@ -121,7 +121,7 @@ $$;
 
 CREATE OR REPLACE FUNCTION rep_ar_pccombined(p_clientid integer, d90a timestamp, d90b timestamp, d60a timestamp, d60b timestamp, d30a timestamp, d30b timestamp,
   d0a timestamp, d0b timestamp, p_asof timestamp, p_prior integer, p_current integer, p_cc integer)
-RETURNS TABLE (PostingCodeID integer, PostingCode varchar, Late90 numeric(19,4), Late60 numeric(19,4), Late30 numeric(19,4), "current" numeric(19,4), Balance numeric(19,4))
+RETURNS TABLE (PostingCodeID integer, PostingCode varchar, PCLate90 numeric(19,4), PCLate60 numeric(19,4), PCLate30 numeric(19,4), PCCurrent numeric(19,4), PCTotal numeric(19,4))
 LANGUAGE sql STABLE AS $$
   SELECT c.PostingCodeID, c.PostingCode, sum(c.Late90), sum(c.Late60), sum(c.Late30), sum(c."current"), sum(c.Balance)
   FROM rep_ar_combined(p_clientid, d90a, d90b, d60a, d60b, d30a, d30b, d0a, d0b, p_asof, p_prior, p_current, p_cc, NULL, true) c
@@ -260,12 +260,12 @@ LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_pcsummary(p_clientid, p_prior, p_
 
 -- Posting code totals of the four aging ranges at once.
 CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesByRangePCSummaryCombined(p_clientid integer, d90a timestamp, d90b timestamp, d60a timestamp, d60b timestamp, d30a timestamp, d30b timestamp, d0a timestamp, d0b timestamp, p_asof timestamp, p_prior integer, p_current integer)
-RETURNS TABLE (PostingCodeID integer, PostingCode varchar, Late90 numeric(19,4), Late60 numeric(19,4), Late30 numeric(19,4), "current" numeric(19,4), Balance numeric(19,4))
+RETURNS TABLE (PostingCodeID integer, PostingCode varchar, PCLate90 numeric(19,4), PCLate60 numeric(19,4), PCLate30 numeric(19,4), PCCurrent numeric(19,4), PCTotal numeric(19,4))
 LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_pccombined(p_clientid, d90a, d90b, d60a, d60b, d30a, d30b, d0a, d0b, p_asof, p_prior, p_current, 0) $$;
 
 -- The same for one cost center.
 CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesByRangePCSummaryCombinedSingleCC(p_clientid integer, d90a timestamp, d90b timestamp, d60a timestamp, d60b timestamp, d30a timestamp, d30b timestamp, d0a timestamp, d0b timestamp, p_asof timestamp, p_prior integer, p_current integer, p_cc integer)
-RETURNS TABLE (PostingCodeID integer, PostingCode varchar, Late90 numeric(19,4), Late60 numeric(19,4), Late30 numeric(19,4), "current" numeric(19,4), Balance numeric(19,4))
+RETURNS TABLE (PostingCodeID integer, PostingCode varchar, PCLate90 numeric(19,4), PCLate60 numeric(19,4), PCLate30 numeric(19,4), PCCurrent numeric(19,4), PCTotal numeric(19,4))
 LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_pccombined(p_clientid, d90a, d90b, d60a, d60b, d30a, d30b, d0a, d0b, p_asof, p_prior, p_current, p_cc) $$;
 
 -- Open balance by transaction account of the items posted in one aging range.
@@ -541,30 +541,36 @@ $$;
 
 -- Each account's budgeted amount over fiscal months p_from..p_to of the approved budget.
 CREATE OR REPLACE FUNCTION LoadReportingAccountBudgetedByRange(p_clientid integer, p_year integer, p_from integer, p_to integer)
-RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, BudgetedAmount numeric(19,4))
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, AcctCategoryID integer,
+               CategoryName varchar, DisplayOrder integer, BudgetedAmount numeric(19,4))
 LANGUAGE sql STABLE AS $$
-  SELECT a.AccountID, a.AccountNumber::varchar, a.AccountName::varchar, t.AccountType::varchar, COALESCE(a.ParentID, 0), sum(b.BudgetedAmount)
+  SELECT a.AccountID, a.AccountNumber::varchar, a.AccountName::varchar, t.AccountType::varchar, COALESCE(a.ParentID, 0), a.AcctCategoryID,
+         ac.CategoryName::varchar, a.DisplayOrder, sum(b.BudgetedAmount)
   FROM rep_budget_amounts(p_clientid, p_year, p_from, p_to, 0) b JOIN Accounts a ON a.AccountID = b.AccountID
-  LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
-  GROUP BY 1, 2, 3, 4, 5 ORDER BY a.AccountNumber;
+  LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID LEFT JOIN AccountCategories ac ON ac.AcctCategoryID = a.AcctCategoryID
+  GROUP BY 1, 2, 3, 4, 5, 6, 7, 8 ORDER BY a.AccountNumber;
 $$;
 
 CREATE OR REPLACE FUNCTION LoadReportingAccountBudgetedByRangeCC(p_clientid integer, p_year integer, p_from integer, p_to integer, p_cc integer)
-RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, CostCenterID integer, BudgetedAmount numeric(19,4))
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, AcctCategoryID integer,
+               CategoryName varchar, DisplayOrder integer, CostCenterID integer, BudgetedAmount numeric(19,4))
 LANGUAGE sql STABLE AS $$
-  SELECT a.AccountID, a.AccountNumber::varchar, a.AccountName::varchar, t.AccountType::varchar, COALESCE(a.ParentID, 0), p_cc, sum(b.BudgetedAmount)
+  SELECT a.AccountID, a.AccountNumber::varchar, a.AccountName::varchar, t.AccountType::varchar, COALESCE(a.ParentID, 0), a.AcctCategoryID,
+         ac.CategoryName::varchar, a.DisplayOrder, p_cc, sum(b.BudgetedAmount)
   FROM rep_budget_amounts(p_clientid, p_year, p_from, p_to, p_cc) b JOIN Accounts a ON a.AccountID = b.AccountID
-  LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
-  GROUP BY 1, 2, 3, 4, 5 ORDER BY a.AccountNumber;
+  LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID LEFT JOIN AccountCategories ac ON ac.AcctCategoryID = a.AcctCategoryID
+  GROUP BY 1, 2, 3, 4, 5, 6, 7, 8 ORDER BY a.AccountNumber;
 $$;
 
 -- Each account's budget for the whole fiscal year.
 CREATE OR REPLACE FUNCTION LoadReportingAnnualBudget(p_clientid integer, p_year integer)
-RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, BudgetedAmount numeric(19,4))
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, AcctCategoryID integer,
+               CategoryName varchar, DisplayOrder integer, BudgetedAmount numeric(19,4))
 LANGUAGE sql STABLE AS $$ SELECT * FROM LoadReportingAccountBudgetedByRange(p_clientid, p_year, 0, 11) $$;
 
 CREATE OR REPLACE FUNCTION LoadReportingAnnualBudgetCC(p_clientid integer, p_year integer, p_cc integer)
-RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, CostCenterID integer, BudgetedAmount numeric(19,4))
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, AcctCategoryID integer,
+               CategoryName varchar, DisplayOrder integer, CostCenterID integer, BudgetedAmount numeric(19,4))
 LANGUAGE sql STABLE AS $$ SELECT * FROM LoadReportingAccountBudgetedByRangeCC(p_clientid, p_year, 0, 11, p_cc) $$;
 
 -- BudgetActualComparison: the first day of a budget's fiscal year.

@@ -1,0 +1,73 @@
+Imports System.Globalization
+Imports System.Threading
+Imports Xunit
+
+' The financial reports of the report runner on the local database's sample book, each run through
+' its own data load (RunReport) as frmReports_WinForms runs it, from the point behind the edition check.
+Public Class FinancialReportsJobTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private ReadOnly mCP As CaliberData.ConnectionParameters
+
+    Public Sub New(db As LocalDatabase)
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("en-US")
+        Reports.Globals.DT = db.Data
+        Common_Objects.Globals.DT = db.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+        mCP = New CaliberData.ConnectionParameters(db.Data.ConnectionString, db.Data.URL, db.Data.ConnectionType, SharedObjects.Globals.gUsr)
+    End Sub
+
+    Private Shared Function Run(report As CommonClasses.ReportBase) As String
+        Dim er As String = ""
+        Assert.True(report.RunReport(er), er)
+        Return report.mHTML
+    End Function
+
+    ' AR aging: at the end of March Tom Baker's home owes its January late fee (25) on the fee account,
+    ' 60 days late; the homes owe 225 in all; James Carter's home, paid up, is left out.
+    <Fact>
+    Public Sub ARAging_ShowsEachHomesOpenBalanceByTransactionAccount()
+        Dim html = Run(New Reports.ARAgingReport(mCP, 1, "Accounts Receivable Aging Report", "Willow Creek HOA", #3/31/2026#, False, False, False))
+        Assert.Contains("<td>WCH-0003</td><td align=""left"">Fees</td><td align=""right"">$25.00</td><td align=""right""></td><td align=""right""></td><td align=""right"">$25.00</td>", html)
+        Assert.Contains("<b>Totals:</b></td><td class=""total"" align=""right"">$225.00</td>", html)
+        Assert.DoesNotContain("WCH-0001", html)
+    End Sub
+
+    ' General ledger: the trial balance of January shows the receivables' debits (charges) and
+    ' credits (payments) and the balance they leave.
+    <Fact>
+    Public Sub GLTrialBalance_ShowsTheMonthsDebitsCreditsAndEndingBalance()
+        Dim ids As New ArrayList From {1, 2, 3, 4, 5, 6, 7, 8, 9}
+        Dim html = Run(New Reports.GLTrialBalanceReport(mCP, 1, ids, #1/1/2026#, #1/31/2026#, "Trial Balance", "Willow Creek HOA", False))
+        Assert.Contains("Homeowner Receivables", html)
+        Assert.Contains("$475.00", html)
+        Assert.Contains("$225.00", html)
+    End Sub
+
+    ' Budget comparison: January's actuals against the approved 2026 budget, whose grounds maintenance
+    ' line is 450 a month, 5,400 for the year.
+    <Fact>
+    Public Sub BudgetComparison_ShowsTheApprovedBudgetBesideTheActuals()
+        Dim html = Run(New Reports.BudgetComparisonSummary(mCP, 1, "Willow Creek HOA", "Budget Comparison", #1/1/2026#, #1/31/2026#, "Net Income", True, Reports.BudgetComparisonSummary.VarianceTypes.Amount))
+        Assert.Contains("align=""right"">$450.00</td>", html)
+        Assert.Contains("$5,400.00", html)
+    End Sub
+
+    ' Without an approved budget for the fiscal year the comparison is refused.
+    <Fact>
+    Public Sub BudgetComparison_WithoutAnApprovedBudget_IsRefused()
+        Dim report As New Reports.BudgetComparisonSummary(mCP, 2, "Harbor View Rentals", "Budget Comparison", #1/1/2026#, #1/31/2026#, "Net Income", True, Reports.BudgetComparisonSummary.VarianceTypes.Amount)
+        Dim er As String = ""
+        Assert.False(report.RunReport(er))
+        Assert.Contains("no approved budget", er)
+    End Sub
+
+    ' Bank balance: the operating account's balance at the end of March, by cost center (the
+    ' January payments of 150 and 100).
+    <Fact>
+    Public Sub BankBalanceSummary_ShowsTheAccountsBalanceByCostCenter()
+        Dim html = Run(New Reports.BankBalanceSummaryByCostCenter(mCP, 1, 1, New ArrayList From {1}, #3/31/2026#))
+        Assert.Contains("Operating", html)
+        Assert.Contains("$250.00", html)
+    End Sub
+End Class
