@@ -7,9 +7,11 @@ Imports Xunit
 Public Class FinancialReportsJobTests
     Implements IClassFixture(Of LocalDatabase)
 
+    Private ReadOnly mDB As LocalDatabase
     Private ReadOnly mCP As CaliberData.ConnectionParameters
 
     Public Sub New(db As LocalDatabase)
+        mDB = db
         Thread.CurrentThread.CurrentCulture = New CultureInfo("en-US")
         Reports.Globals.DT = db.Data
         Common_Objects.Globals.DT = db.Data
@@ -69,5 +71,34 @@ Public Class FinancialReportsJobTests
         Dim html = Run(New Reports.BankBalanceSummaryByCostCenter(mCP, 1, 1, New ArrayList From {1}, #3/31/2026#))
         Assert.Contains("Operating", html)
         Assert.Contains("$250.00", html)
+    End Sub
+
+    ' Check register: a check paying Bright Spark Electric's open bill, saved as the AP payment job
+    ' saves it, is listed under the operating account with the bill and the expense account it paid.
+    <Fact>
+    Public Sub CheckRegister_ListsEachCheckWithTheBillsItPaid()
+        Dim d As CaliberData.Data = mDB.Data, er As String = "", ds As New DataSet
+        Assert.True(d.SelectFill("EXEC LoadInvoiceFromID 2", "Inv", ds, er), er)
+        Assert.True(d.SelectFill("EXEC LoadInvoiceLineItems 2", "ILI", ds, er), er)
+        Dim inv As New APClasses.Invoice(ds.Tables("Inv").Rows(0), d.ConnectionString, d.URL, d.ConnectionType, 1)
+        Dim line As New APClasses.InvoiceLineItem(d.ConnectionString, d.URL, d.ConnectionType, 1, ds.Tables("ILI").Rows(0))
+        Dim pmt As New APClasses.Payment(d.ConnectionString, d.URL, d.ConnectionType, 1, False, AlmeVo.Enums.PaymentTypes.Check)
+        pmt.ClientID = 2
+        pmt.PaymentGLAccountID1 = 10
+        pmt.PayeeType = AlmeVo.Enums.ObjectTypes.Vendor
+        pmt.PayeeID = 2
+        pmt.PayeeName = "Bright Spark Electric"
+        pmt.Amount = 275D
+        pmt.PaymentDate = #2/3/2026#
+        pmt.Invoices.Add(inv)
+        Assert.True(pmt.SaveNoPost(d, er), er)
+        Assert.True(New APClasses.AppliedPaymentAP(d.ConnectionString, d.URL, d.ConnectionType, 1) With {
+            .PaymentID = pmt.PaymentID, .InvoiceID = inv.InvoiceID, .LineItemID = line.LineItemID, .PaymentGLAccount = 10, .CostCenterID = 3, .Amount = 275D}.Save(er), er)
+
+        Dim html = Run(New Reports.CheckRegisterReport(mCP, 2, 10, "Operating Cash", #2/1/2026#, #2/28/2026#, "Check Register", "Harbor View Rentals", False))
+        Assert.Contains(pmt.PostedCheckNumber.ToString(), html)
+        Assert.Contains("BSE-2001", html)
+        Assert.Contains("5200 Repairs and Maintenance", html)
+        Assert.Contains("$275.00", html)
     End Sub
 End Class
