@@ -1,0 +1,76 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+' The report runner's jobs through 089's own classes and forms, on the local database, from the point
+' behind the edition check: user report definitions, report groups, the board packet and the other reports.
+Public Class ReportRunnerJobTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Reports.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+    End Sub
+
+    ' Define reports (frmDefineReports): a saved definition comes back with its column and property, and
+    ' joins the report list as report -ID.
+    <Fact>
+    Public Sub ASavedReportDefinition_LoadsBackWithItsColumnsAndJoinsTheReportList()
+        Dim er As String = ""
+        Dim urd As New Reports.UserReportDefinition() With {.ReportName = "Owners by lot", .BaseType = AlmeVo.Enums.ReportTypes.Homeowner}
+        urd.URDColumns1.Add(New Reports.UserReportDefinition.URDCol("LotNumber", "Lot", 0, True, Reports.UserReportDefinition.ColumnTypes.ARAgingUnitNumber))
+        urd.PropertyList = New List(Of Reports.UserReportProperty) From {New Reports.UserReportProperty("Title", "Owners", 0)}
+        Assert.True(urd.Save(er), er)
+
+        Dim back As New Reports.UserReportDefinition() With {.ID = urd.ID}
+        Dim col = Assert.Single(back.URDColumns1.Cast(Of Reports.UserReportDefinition.URDCol)())
+        Assert.Equal("Lot", col.ToString())
+        Assert.Equal("Owners by lot", back.ReportName)
+        Assert.Equal("Owners", Assert.Single(back.PropertyList).PropertyValue)
+
+        Dim list As New ArrayList
+        Reports.Globals.LoadReportListShallow(Nothing, list, False, "", 1, mDB.Data, False, False)
+        Assert.Contains(list.Cast(Of Reports.ReportObj)(), Function(r) r.ReportID = -urd.ID AndAlso r.Name = "Owners by lot")
+    End Sub
+
+    ' Report groups (frmManageReportGroups): a saved master group with a report is listed again, with that
+    ' report, when the form opens.
+    <Fact>
+    Public Sub ASavedReportGroup_IsListedWithItsReportWhenTheFormOpens()
+        Dim er As String = ""
+        Dim rg As New Reports.ReportGroup(0) With {.ReportGroupName = "Board month end"}
+        rg.AddChildReport(New Reports.ReportComboObj(-2, "Balance Sheet") With {.ReportType = CType(2, AlmeVo.Enums.ReportTypes)})
+        Assert.True(rg.Save(er), er)
+        RunSta(Sub()
+                    Using f As New Reports.frmManageReportGroups(0, "", False, "", CType(-1, AlmeVo.Enums.CaliberMainModules))
+                        Dim groups = CType(Control(f, "cmbGroups").Items, IEnumerable).Cast(Of Reports.ReportGroup)()
+                        Dim g = groups.Single(Function(x) x.ReportGroupID = rg.ReportGroupID)
+                        Assert.Equal(-2, Assert.Single(g.ChildReports.Cast(Of Reports.ChildReportGroup)()).ReportID)
+                    End Using
+                End Sub)
+    End Sub
+
+    ' The program's UI thread is single-threaded apartment: the forms are built on such a thread.
+    Private Shared Sub RunSta(body As Action)
+        Dim failure As Exception = Nothing
+        Dim t As New Threading.Thread(Sub()
+                                          Try
+                                              body()
+                                          Catch ex As Exception
+                                              failure = ex
+                                          End Try
+                                      End Sub)
+        t.SetApartmentState(Threading.ApartmentState.STA)
+        t.Start()
+        t.Join()
+        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
+    End Sub
+
+    ' A designer's control (a WithEvents field stands as a property of that name).
+    Private Shared Function Control(owner As Object, name As String) As Object
+        Return owner.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(owner)
+    End Function
+End Class
