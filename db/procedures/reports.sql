@@ -312,3 +312,197 @@ LANGUAGE sql STABLE AS $$
     JOIN Units u ON u.UnitID = ua.UnitID
   WHERE u.ClientID = $1 AND coalesce(ct.OptOut, false) AND NOT coalesce(ct.IsDeleted, false)
 $$;
+
+-- ===== The board packet (BoardPacketReport): one result a section, for a client and a period =====
+
+-- The client's header: legal name, place, type, manager, when assessments are due and late.
+CREATE OR REPLACE FUNCTION BoardPacket_GetClientInfo(p_ClientID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, LegalName varchar, City varchar, State varchar, CommunityType varchar,
+  ManagerName varchar, ManagerCredential varchar, AssistantName varchar, AssessmentDueDay integer, LateAfterDays integer)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName::varchar, coalesce(nullif(c.LegalName, ''), c.ClientName)::varchar, c.OfficialCity::varchar, c.OfficialState::varchar,
+         coalesce(nullif(c.ClientTypeText, ''), CASE c.MainModule WHEN 2 THEN 'Rental' WHEN 5 THEN 'Corporate' ELSE 'Homeowners Association' END)::varchar,
+         trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, ''))::varchar, e.Suffix::varchar,
+         (SELECT trim(coalesce(a.FirstName, '') || ' ' || coalesce(a.LastName, '')) FROM Employees a WHERE a.EmployeeID = e.CoveringUserID)::varchar,
+         c.StatementDay, c.StatementLateDays
+  FROM Clients c LEFT JOIN Employees e ON e.EmployeeID = c.ManagerID WHERE c.ClientID = $1
+$$;
+
+-- The members of the client's board (ContactGroupID 0: its groups that are not the architectural committee),
+-- current ones only when asked.
+CREATE OR REPLACE FUNCTION BoardPacket_GetBoardMembers(p_ClientID integer, p_ContactGroupID integer, p_CurrentOnly boolean)
+RETURNS TABLE (Name varchar, Role varchar, Title varchar, StartDate timestamp, EndDate timestamp, Email varchar, GroupName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(cc.Name, ct.DisplayName)::varchar, l.Title::varchar, l.Title::varchar, l.StartDate, l.EndDate, ct.Email::varchar, g.GroupName::varchar
+  FROM LinkContactToContactGroup l JOIN ContactGroups g ON g.GroupID = l.ContactGroupID AND NOT g.IsDeleted
+    LEFT JOIN ClientContacts cc ON coalesce(l.ContactType, 0) = 0 AND cc.ClientContactID = l.ContactID
+    LEFT JOIN Contacts ct ON coalesce(l.ContactType, 0) <> 0 AND ct.ContactID = l.ContactID
+  WHERE g.ClientID = $1 AND NOT coalesce(l.IsDeleted, false)
+    AND (g.GroupID = $2 OR (coalesce($2, 0) = 0 AND NOT coalesce(g.ArcCommittee, false)))
+    AND (NOT coalesce($3, false) OR ((l.StartDate IS NULL OR l.StartDate <= LOCALTIMESTAMP) AND (l.EndDate IS NULL OR l.EndDate >= LOCALTIMESTAMP)))
+  ORDER BY g.GroupName, l.StartDate, 1
+$$;
+
+-- Income and expense by account category: the period's posted amount against the approved budget of its months.
+CREATE OR REPLACE FUNCTION BoardPacket_GetFinancialSummary(p_ClientID integer, p_UserID integer, p_StartDate timestamp, p_EndDate timestamp)
+RETURNS TABLE (CategoryName varchar, AccountType varchar, ActualAmount numeric, BudgetAmount numeric, VarianceAmount numeric)
+LANGUAGE sql STABLE AS $$
+  WITH acct AS (
+    SELECT a.AccountID, coalesce(ac.CategoryName, a.AccountName)::varchar AS CategoryName, t.AccountType::varchar AS AccountType,
+           coalesce(t.DebitPositive, t.AccountTypeID IN (1, 5)) AS DebitPositive
+    FROM Accounts a JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+      LEFT JOIN AccountCategories ac ON ac.AcctCategoryID = a.AcctCategoryID AND a.AcctCategoryID > 0
+    WHERE a.ClientID = $1 AND a.AccountTypeID IN (4, 5) AND NOT coalesce(a.IsDeleted, false)),
+  actual AS (
+    SELECT g.AccountID, sum(CASE WHEN g.Debit = x.DebitPositive THEN g.Amount ELSE -g.Amount END) AS Amt
+    FROM GeneralLedger g JOIN acct x ON x.AccountID = g.AccountID
+    WHERE g.ClientID = $1 AND NOT coalesce(g.IsDeleted, false) AND g.PostingDate BETWEEN $3 AND $4 GROUP BY g.AccountID),
+  budget AS (
+    SELECT bl.AccountID, sum(bi.Amount) AS Amt
+    FROM Budgets b JOIN BudgetLines bl ON bl.BudgetID = b.BudgetID AND NOT coalesce(bl.IsDeleted, false)
+      JOIN BudgetItems bi ON bi.BudgetLineID = bl.BudgetLineID AND NOT bi.IsDeleted
+    WHERE b.ClientID = $1 AND b.Approved AND NOT b.IsDeleted
+      AND make_date(b.Year, bi.Month, 1) BETWEEN date_trunc('month', $3)::date AND $4::date
+    GROUP BY bl.AccountID)
+  SELECT x.CategoryName, x.AccountType, coalesce(sum(ac.Amt), 0)::numeric(19,4), coalesce(sum(bu.Amt), 0)::numeric(19,4),
+         (coalesce(sum(ac.Amt), 0) - coalesce(sum(bu.Amt), 0))::numeric(19,4)
+  FROM acct x LEFT JOIN actual ac ON ac.AccountID = x.AccountID LEFT JOIN budget bu ON bu.AccountID = x.AccountID
+  GROUP BY x.CategoryName, x.AccountType
+  HAVING coalesce(sum(ac.Amt), 0) <> 0 OR coalesce(sum(bu.Amt), 0) <> 0
+  ORDER BY x.AccountType, x.CategoryName
+$$;
+
+-- The client's open delinquencies (opened by the period's end) by stage: accounts and their balances.
+CREATE OR REPLACE FUNCTION BoardPacket_GetDelinquencyStageSummary(p_ClientID integer, p_UserID integer, p_StartDate timestamp,
+  p_EndDate timestamp, p_IncludeNotes boolean)
+RETURNS TABLE (Stage varchar, TotalAccounts integer, Balance numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(s.StageName, 'No Stage')::varchar, count(DISTINCT d.UnitAccountID)::integer,
+         coalesce(sum(ua_balance(d.UnitAccountID, $4)), 0)::numeric(19,4)
+  FROM Delinquencies d LEFT JOIN DelinquencyStages s ON s.StageID = d.StageID
+  WHERE d.ClientID = $1 AND NOT d.IsDeleted AND coalesce(d.Closed, 0) = 0 AND (d.DelinquencyDate IS NULL OR d.DelinquencyDate <= $4)
+  GROUP BY s.StageName, s.DisplayOrder ORDER BY s.DisplayOrder, 1
+$$;
+
+-- The same delinquencies one by one (notes: the delinquency's description, when asked).
+CREATE OR REPLACE FUNCTION BoardPacket_GetDelinquencyDetail(p_ClientID integer, p_UserID integer, p_StartDate timestamp,
+  p_EndDate timestamp, p_IncludeNotes boolean)
+RETURNS TABLE (DelinquencyID integer, AccountNumber varchar, Location varchar, Stage varchar, StageDate timestamp, Balance numeric, Notes text)
+LANGUAGE sql STABLE AS $$
+  SELECT d.DelinquencyID, ua.AccountNumber::varchar, trim(coalesce(u.UnitNumber, '') || ' ' || coalesce(u.Address1, ''))::varchar,
+         s.StageName::varchar, coalesce(d.LastModified, d.DelinquencyDate), ua_balance(d.UnitAccountID, $4),
+         CASE WHEN $5 THEN d.Description END
+  FROM Delinquencies d LEFT JOIN DelinquencyStages s ON s.StageID = d.StageID
+    LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = d.UnitAccountID LEFT JOIN Units u ON u.UnitID = d.UnitID
+  WHERE d.ClientID = $1 AND NOT d.IsDeleted AND coalesce(d.Closed, 0) = 0 AND (d.DelinquencyDate IS NULL OR d.DelinquencyDate <= $4)
+  ORDER BY s.DisplayOrder, u.UnitNumber
+$$;
+
+-- The violations of the period (by their date, or with DateFromOption 3 by their closing) by category, counted by
+-- status (ViolationStatuses: 0 open, 1 closed, 2 monitored, 3 cancelled, 4 past due).
+CREATE OR REPLACE FUNCTION BoardPacket_GetViolationCategoryBreakdown(p_ClientID integer, p_UserID integer, p_StartDate timestamp,
+  p_EndDate timestamp, p_DateFromOption integer)
+RETURNS TABLE (CategoryName varchar, CategoryCount integer, OpenCount integer, ClosedCount integer, PastDueCount integer,
+  MonitoredCount integer, RequestCount integer, OtherStatusCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(k.CategoryName, 'Uncategorized')::varchar, count(*)::integer, count(*) FILTER (WHERE v.Status = 0)::integer,
+         count(*) FILTER (WHERE v.Status = 1)::integer, count(*) FILTER (WHERE v.Status = 4)::integer,
+         count(*) FILTER (WHERE v.Status = 2)::integer, 0, count(*) FILTER (WHERE v.Status NOT IN (0, 1, 2, 4))::integer
+  FROM Violations v LEFT JOIN KBCategories k ON k.KBCatID = v.KBCatID
+  WHERE v.ClientID = $1 AND NOT v.IsDeleted
+    AND CASE WHEN $5 = 3 THEN v.ClosedDate ELSE v.ViolationDate END BETWEEN $3 AND $4
+  GROUP BY 1 ORDER BY 2 DESC, 1
+$$;
+
+CREATE OR REPLACE FUNCTION BoardPacket_GetViolationDetail(p_ClientID integer, p_UserID integer, p_StartDate timestamp,
+  p_EndDate timestamp, p_DateFromOption integer)
+RETURNS TABLE (ViolationID integer, ViolationNumber varchar, Date timestamp, Category varchar, Location varchar, Status varchar, Notes text)
+LANGUAGE sql STABLE AS $$
+  SELECT v.ViolationID, coalesce(v.ViolationNumber, v.ViolationID::text)::varchar, v.ViolationDate,
+         coalesce(i.ItemName, k.CategoryName)::varchar, trim(coalesce(u.UnitNumber, '') || ' ' || coalesce(u.Address1, ''))::varchar,
+         (CASE v.Status WHEN 0 THEN 'Open' WHEN 1 THEN 'Closed' WHEN 2 THEN 'Monitored' WHEN 3 THEN 'Cancelled' WHEN 4 THEN 'Past Due' ELSE 'Other' END)::varchar,
+         v.Description
+  FROM Violations v LEFT JOIN KBCategories k ON k.KBCatID = v.KBCatID LEFT JOIN KBItems i ON i.KBItemID = v.KBItemID
+    LEFT JOIN Units u ON u.UnitID = v.UnitID
+  WHERE v.ClientID = $1 AND NOT v.IsDeleted
+    AND CASE WHEN $5 = 3 THEN v.ClosedDate ELSE v.ViolationDate END BETWEEN $3 AND $4
+  ORDER BY v.ViolationDate, v.ViolationID
+$$;
+
+-- The work orders of the period by category, counted by status (MaintenanceStatuses: 0 open, 1 closed, 2 monitored,
+-- 3 service request; an open one past its deadline is past due).
+CREATE OR REPLACE FUNCTION BoardPacket_GetMaintenanceCategoryBreakdown(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp,
+  p_UserID integer, p_DateFromOption integer)
+RETURNS TABLE (CategoryName varchar, CategoryCount integer, OpenCount integer, ClosedCount integer, PastDueCount integer,
+  MonitoredCount integer, ServiceRequestCount integer, OtherStatusCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(k.CategoryName, 'Uncategorized')::varchar, count(*)::integer,
+         count(*) FILTER (WHERE m.Status = 0 AND NOT coalesce(m.DeadlineDate < LOCALTIMESTAMP, false))::integer,
+         count(*) FILTER (WHERE m.Status = 1)::integer,
+         count(*) FILTER (WHERE m.Status = 0 AND coalesce(m.DeadlineDate < LOCALTIMESTAMP, false))::integer,
+         count(*) FILTER (WHERE m.Status = 2)::integer, count(*) FILTER (WHERE m.Status = 3)::integer,
+         count(*) FILTER (WHERE m.Status > 3)::integer
+  FROM MaintenanceProblems m LEFT JOIN KBCategories k ON k.KBCatID = m.KBCatID
+  WHERE m.ClientID = $1 AND NOT m.IsDeleted AND m.ProblemDate BETWEEN $2 AND $3
+  GROUP BY 1 ORDER BY 2 DESC, 1
+$$;
+
+CREATE OR REPLACE FUNCTION BoardPacket_GetMaintenanceDetail(p_ClientID integer, p_UserID integer, p_StartDate timestamp,
+  p_EndDate timestamp, p_DateFromOption integer)
+RETURNS TABLE (ProblemID integer, WorkOrderNumber varchar, Opened timestamp, Category varchar, Location varchar, Status varchar, ProblemStatusText varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT m.ProblemID, coalesce(m.WorkOrderNumber, m.ProblemID::text)::varchar, m.ProblemDate, k.CategoryName::varchar,
+         coalesce(nullif(m.JobLocation, ''), trim(coalesce(u.UnitNumber, '') || ' ' || coalesce(u.Address1, '')))::varchar,
+         (CASE m.Status WHEN 0 THEN 'Open' WHEN 1 THEN 'Closed' WHEN 2 THEN 'Monitored' WHEN 3 THEN 'Service Request' ELSE 'Other' END)::varchar,
+         ps.Status::varchar
+  FROM MaintenanceProblems m LEFT JOIN KBCategories k ON k.KBCatID = m.KBCatID
+    LEFT JOIN ProblemStatuses ps ON ps.StatusID = m.ProblemStatusID
+    LEFT JOIN Units u ON u.UnitID = m.RefID AND m.RefType = 1
+  WHERE m.ClientID = $1 AND NOT m.IsDeleted AND m.ProblemDate BETWEEN $3 AND $4
+  ORDER BY m.ProblemDate, m.ProblemID
+$$;
+
+-- The architectural applications started in the period by process, counted by primary status
+-- (PrimaryArchitecturalStatuses: -2 approved, -3 rejected, any other in process).
+CREATE OR REPLACE FUNCTION BoardPacket_GetArchitecturalCategoryBreakdown(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp,
+  p_UserID integer, p_DateFromOption integer)
+RETURNS TABLE (CategoryName varchar, CategoryCount integer, ApprovedCount integer, InProcessCount integer, RejectedCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(p.Name, 'Architectural Request')::varchar, count(*)::integer, count(*) FILTER (WHERE a.PrimaryStatus = -2)::integer,
+         count(*) FILTER (WHERE coalesce(a.PrimaryStatus, 0) NOT IN (-2, -3))::integer, count(*) FILTER (WHERE a.PrimaryStatus = -3)::integer
+  FROM ArchitecturalItems a LEFT JOIN Arc_Processes p ON p.ProcessID = a.ProcessID
+  WHERE a.ClientID = $1 AND NOT a.IsDeleted AND a.ProcessStartDate BETWEEN $2 AND $3
+  GROUP BY 1 ORDER BY 2 DESC, 1
+$$;
+
+CREATE OR REPLACE FUNCTION BoardPacket_GetArchitecturalDetail(p_ClientID integer, p_UserID integer, p_StartDate timestamp,
+  p_EndDate timestamp, p_DateFromOption integer)
+RETURNS TABLE (ArchitecturalID integer, ApplicationNumber varchar, Submitted timestamp, Type varchar, Location varchar, Status varchar, Notes text)
+LANGUAGE sql STABLE AS $$
+  SELECT a.ArchitecturalID, a.ArchitecturalID::varchar, a.ProcessStartDate, p.Name::varchar,
+         trim(coalesce(u.UnitNumber, '') || ' ' || coalesce(u.Address1, ''))::varchar,
+         coalesce(s.StatusText, CASE a.PrimaryStatus WHEN -2 THEN 'Approved' WHEN -3 THEN 'Rejected' ELSE 'In Process' END)::varchar, NULL::text
+  FROM ArchitecturalItems a LEFT JOIN Arc_Processes p ON p.ProcessID = a.ProcessID LEFT JOIN Arc_Stages s ON s.StageID = a.StageID
+    LEFT JOIN Units u ON u.UnitID = a.UnitID
+  WHERE a.ClientID = $1 AND NOT a.IsDeleted AND a.ProcessStartDate BETWEEN $3 AND $4
+  ORDER BY a.ProcessStartDate, a.ArchitecturalID
+$$;
+
+-- The client's invoices of the period counted by where they stand in the approval workflow.
+CREATE OR REPLACE FUNCTION BoardPacket_GetInvoiceStatusSummary(p_ClientID integer, p_UserID integer, p_StartDate timestamp, p_EndDate timestamp)
+RETURNS TABLE (StatusText varchar, StatusCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT st::varchar, count(*)::integer FROM (
+    SELECT CASE WHEN coalesce(i.Voided, false) THEN 'Voided'
+                WHEN coalesce(i.Rejected, false) THEN 'Rejected'
+                WHEN coalesce(i.OnHold, false) THEN 'On Hold'
+                WHEN i.PaymentDate IS NOT NULL THEN 'Paid'
+                WHEN coalesce(i.ReadyToPay, false) THEN 'Ready to Pay'
+                WHEN coalesce(i.APApproved, false) THEN 'Awaiting Payment'
+                WHEN coalesce(i.BoardApproved, false) THEN 'Awaiting AP Approval'
+                WHEN coalesce(i.MgrApproved, false) THEN 'Awaiting Board Approval'
+                WHEN coalesce(i.Validated, false) THEN 'Awaiting Manager Approval'
+                ELSE 'Awaiting Validation' END AS st
+    FROM Invoices i WHERE i.ClientID = $1 AND NOT coalesce(i.IsDeleted, false) AND i.InvoiceDate BETWEEN $3 AND $4) x
+  GROUP BY st ORDER BY 2 DESC, 1
+$$;

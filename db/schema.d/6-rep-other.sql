@@ -57,3 +57,11 @@ ALTER TABLE Client_Reports ADD COLUMN IF NOT EXISTS ID serial;
 ALTER TABLE Client_Reports ADD COLUMN IF NOT EXISTS Disabled boolean NOT NULL DEFAULT false;
 ALTER TABLE Client_Reports ADD COLUMN IF NOT EXISTS DisplayOrder integer NOT NULL DEFAULT 0;
 ALTER TABLE Client_Reports ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
+
+-- The board packet's architectural counts read an application's status and start (ArchitecturalItem's row).
+ALTER TABLE ArchitecturalItems ADD COLUMN IF NOT EXISTS ProcessID integer;
+ALTER TABLE ArchitecturalItems ADD COLUMN IF NOT EXISTS RequestTypeID integer;
+ALTER TABLE ArchitecturalItems ADD COLUMN IF NOT EXISTS ProcessStartDate timestamp;
+ALTER TABLE ArchitecturalItems ADD COLUMN IF NOT EXISTS Status integer;
+ALTER TABLE ArchitecturalItems ADD COLUMN IF NOT EXISTS PrimaryStatus integer;
+ALTER TABLE ArchitecturalItems ADD COLUMN IF NOT EXISTS StageID integer;
