@@ -53,6 +53,17 @@ Public Class ReportRunnerJobTests
                 End Sub)
     End Sub
 
+    ' The board packet (BoardPacketReport) on the sample book: its sections are filled from the client's data.
+    <Fact>
+    Public Sub TheBoardPacket_ShowsTheClientAndItsPeriodsIncome()
+        Dim er As String = ""
+        Dim report As New Reports.BoardPacketReport(ReportRun.Cp(), 1, "Willow Creek HOA", #1/1/2026#, #12/31/2026#, 1, True)
+        Assert.True(report.RunHTMLReport(er), er)
+        Assert.Contains("Willow Creek Homeowners Association", report.mHTML)
+        Assert.Contains("Assessment Income", report.mHTML)
+        Assert.Contains("Awaiting Validation", report.mHTML)
+    End Sub
+
     ' The program's UI thread is single-threaded apartment: the forms are built on such a thread.
     Private Shared Sub RunSta(body As Action)
         Dim failure As Exception = Nothing
