@@ -506,3 +506,74 @@ LANGUAGE sql STABLE AS $$
     FROM Invoices i WHERE i.ClientID = $1 AND NOT coalesce(i.IsDeleted, false) AND i.InvoiceDate BETWEEN $3 AND $4) x
   GROUP BY st ORDER BY 2 DESC, 1
 $$;
+
+-- ===== The homeowner reports (089): one row an account and its primary contact =====
+-- Bits sent in an EXEC text arrive as 1/0: such parameters are integers here.
+
+-- A homeowner account with its home, its primary contact (with mailing address, e-mail, phone), its
+-- balance and last payment: the columns the homeowner reports and the user report definitions read.
+CREATE OR REPLACE VIEW rpt_homeowner_rows AS
+  SELECT ua.ClientID, c.ClientCode, c.ClientName, c.AccountNumbersRun, u.GroupID, g.GroupName, g.GroupCode,
+         ua.UnitID, ua.UnitAccountID, ua.AccountNumber, ua.PriorAccountNumber, ua.OfficialDeedNames, ua.IsCurrent, ua.StartDate, ua.EndDate,
+         0 AS TAcctID, NULL::varchar AS TAcctName,
+         ct.ContactID, ct.DisplayName, coalesce(ct.FirstName1, ct.FirstName) AS FirstName, coalesce(ct.LastName1, ct.LastName) AS LastName,
+         coalesce(ct.FirstName1, ct.FirstName) AS FirstName1, coalesce(ct.LastName1, ct.LastName) AS LastName1, ct.FirstName2, ct.LastName2,
+         ct.Entity, ct.InCareOf, coalesce(ct.Email1, ct.Email) AS Email, coalesce(ct.OptOut, false) AS OptOut, ct.DOB1 AS BirthDate, ct.DOB2 AS BirthDate2,
+         (SELECT p.Number FROM LinkPhone lp JOIN Phones p ON p.PhoneID = lp.PhoneID AND NOT p.IsDeleted
+           WHERE lp.RefType = 24 AND lp.RefID = ct.ContactID ORDER BY p.IsPrimary DESC, p.PhoneID LIMIT 1) AS Phone,
+         coalesce(l.IsOwner, true) AS IsOwner, coalesce(l.IsOccupant, false) AS IsOccupant, coalesce(l.IsRenter, false) AS IsRenter,
+         coalesce(l.IsPrimary, true) AS IsPrimary, ct.DisplayName AS PrimaryOwner,
+         CASE WHEN coalesce(ct.SameAsUnit, true) THEN u.Address1 ELSE ct.Address1 END AS MailingAddress1,
+         CASE WHEN coalesce(ct.SameAsUnit, true) THEN u.Address2 ELSE ct.Address2 END AS MailingAddress2,
+         CASE WHEN coalesce(ct.SameAsUnit, true) THEN u.UnitNumber ELSE ct.UnitNumber END AS MailingAddressUnitNumber,
+         CASE WHEN coalesce(ct.SameAsUnit, true) THEN u.City ELSE ct.City END AS MailingCity,
+         CASE WHEN coalesce(ct.SameAsUnit, true) THEN u.State ELSE ct.State END AS MailingState,
+         CASE WHEN coalesce(ct.SameAsUnit, true) THEN u.ZipCode ELSE ct.ZipCode END AS MailingZipCode,
+         CASE WHEN coalesce(ct.SameAsUnit, true) THEN u.Country ELSE ct.Country END AS MailingCountry,
+         u.UnitNumber, u.LotNumber, u.Block, u.Address1, u.Address2, u.City, u.State, u.ZipCode, u.Country, u.ParcelNumber, u.FilingNumber,
+         u.AnnexDate, u.DistrictNumber, u.DriveOrder, ua.NextDuesAmount, u.ParkingSpaces, u.BillableSQFT, u.PercentOwnership, coalesce(u.Vacant, false) AS Vacant,
+         u.VacancyChangeDate, u.RequiredWorkingCapital, u.WorkingCapitalBalance, coalesce(u.IsHOARental, false) AS IsHOARental,
+         EXISTS (SELECT 1 FROM LinkContactToUnitAccount r WHERE r.UnitAccountID = ua.UnitAccountID AND r.IsRenter AND NOT r.IsDeleted) AS HasRenter,
+         ua_balance(ua.UnitAccountID) AS Balance, ua_balance(ua.UnitAccountID) AS CurrentAccountBalance,
+         (SELECT t.PostingDate FROM ARTransactions t WHERE t.UnitAccountID = ua.UnitAccountID AND NOT t.IsDeleted AND t.Amount < 0 ORDER BY t.PostingDate DESC LIMIT 1) AS LastPaymentDate,
+         (SELECT -t.Amount FROM ARTransactions t WHERE t.UnitAccountID = ua.UnitAccountID AND NOT t.IsDeleted AND t.Amount < 0 ORDER BY t.PostingDate DESC LIMIT 1) AS LastPaymentAmount,
+         CASE WHEN ua.IsCurrent THEN 'Current' ELSE 'Prior' END AS Status, ast.AlternateStatus,
+         lg.UserName, lg.Password
+  FROM UnitAccounts ua JOIN Units u ON u.UnitID = ua.UnitID AND NOT u.IsDeleted
+    JOIN Clients c ON c.ClientID = ua.ClientID
+    LEFT JOIN Groups g ON g.GroupID = u.GroupID
+    LEFT JOIN LATERAL (SELECT * FROM LinkContactToUnitAccount x WHERE x.UnitAccountID = ua.UnitAccountID AND NOT x.IsDeleted
+                       ORDER BY x.IsPrimary DESC, x.IsOwner DESC, x.UnitAccountContactID LIMIT 1) l ON true
+    LEFT JOIN Contacts ct ON ct.ContactID = l.ContactID
+    LEFT JOIN AlternateStatuses ast ON ast.AlternateStatusID = ua.AlternateStatusID
+    LEFT JOIN Logins lg ON lg.LoginID = ct.LoginID1 AND NOT lg.IsDeleted
+  WHERE NOT ua.IsDeleted;
+
+-- HomeownerReport: "EXEC [LoadHomeownerReportData] <ClientID>, <OverridePhoneEmail 1/0>" -> the client's accounts.
+CREATE OR REPLACE FUNCTION LoadHomeownerReportData(p_ClientID integer, p_OverridePhoneEmail integer) RETURNS SETOF rpt_homeowner_rows
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM rpt_homeowner_rows r WHERE r.ClientID = $1 ORDER BY r.LotNumber, r.UnitNumber, r.IsCurrent DESC, r.StartDate
+$$;
+
+-- HomeOwnerResaleReport: "RPT_LoadHomeownerResaleReportData" (ClientID, StartDate, EndDate, UseProcessDateInstead) -> the
+-- accounts of the client that began (changed hands) in the period.
+CREATE OR REPLACE FUNCTION RPT_LoadHomeownerResaleReportData(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp,
+  p_UseProcessDateInstead boolean) RETURNS SETOF rpt_homeowner_rows
+LANGUAGE sql STABLE AS $$
+  SELECT r.* FROM rpt_homeowner_rows r JOIN UnitAccounts ua ON ua.UnitAccountID = r.UnitAccountID
+  WHERE r.ClientID = $1 AND CASE WHEN coalesce($4, false) THEN coalesce(ua.LastModified, r.StartDate) ELSE r.StartDate END BETWEEN $2 AND $3
+  ORDER BY r.StartDate, r.LotNumber, r.UnitNumber
+$$;
+
+-- ContactBasedReport: "EXEC [LoadContactHomeownerReportData] <ClientID>" -> every contact of the client's accounts.
+CREATE OR REPLACE FUNCTION LoadContactHomeownerReportData(p_ClientID integer)
+RETURNS TABLE (ContactID integer, UnitAccountID integer, UnitID integer, AccountNumber varchar, DisplayName varchar, Email varchar,
+  PrimaryPhone varchar, IsCurrent boolean, IsOwner boolean, IsRenter boolean, IsOccupant boolean, IsPrimary boolean,
+  UnitNumber varchar, LotNumber integer, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT cr.ContactID, cr.UnitAccountID, cr.UnitID, ua.AccountNumber::varchar, cr.DisplayName::varchar, cr.Email1::varchar, cr.PrimaryPhone::varchar,
+         cr.IsCurrent, coalesce(cr.IsOwner, false), coalesce(cr.Renter, false), coalesce(cr.IsOccupant, false), coalesce(cr.IsPrimary, false),
+         u.UnitNumber::varchar, u.LotNumber, u.Address1::varchar, u.Address2::varchar, u.City::varchar, u.State::varchar, u.ZipCode::varchar
+  FROM contact_rows cr JOIN UnitAccounts ua ON ua.UnitAccountID = cr.UnitAccountID JOIN Units u ON u.UnitID = cr.UnitID
+  WHERE cr.ClientID = $1 ORDER BY u.LotNumber, u.UnitNumber, cr.IsPrimary DESC, cr.DisplayName
+$$;
