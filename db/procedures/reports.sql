@@ -577,3 +577,79 @@ LANGUAGE sql STABLE AS $$
   FROM contact_rows cr JOIN UnitAccounts ua ON ua.UnitAccountID = cr.UnitAccountID JOIN Units u ON u.UnitID = cr.UnitID
   WHERE cr.ClientID = $1 ORDER BY u.LotNumber, u.UnitNumber, cr.IsPrimary DESC, cr.DisplayName
 $$;
+
+-- ===== Owner ledgers (OwnerLedgerOutput) =====
+
+-- "EXEC [LoadAllClientARTransactionsForLedgers] <ClientID>" -> every AR transaction of the client's accounts.
+CREATE OR REPLACE FUNCTION LoadAllClientARTransactionsForLedgers(p_ClientID integer)
+RETURNS TABLE (ARTransactionID integer, UnitAccountID integer, TAcctID integer, PostingDate timestamp, PostingCode varchar,
+  Description varchar, RefNumber varchar, Amount numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT t.ARTransactionID, t.UnitAccountID, t.TAcctID, t.PostingDate, pc.PostingCode::varchar,
+         coalesce(nullif(t.Description, ''), pc.LineItemDescription)::varchar, t.RefNumber::varchar, t.Amount
+  FROM ARTransactions t JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID
+    LEFT JOIN PostingCodes pc ON pc.PostingCodeID = t.PostingCodeID
+  WHERE ua.ClientID = $1 AND NOT t.IsDeleted ORDER BY t.UnitAccountID, t.PostingDate, t.ARTransactionID
+$$;
+
+-- "EXEC [LoadUnitAccountBalancesForLedgersByClient] <ClientID>, <EndDate>, <TAcctID>, <CombineTAccts 1/0>" -> each
+-- account of the client with each of its transaction accounts (TAcctID 0: all the client's), its home, its primary
+-- contact's mailing address and its balance at the end date (all transaction accounts together when combined).
+CREATE OR REPLACE FUNCTION LoadUnitAccountBalancesForLedgersByClient(p_ClientID integer, p_EndDate timestamp, p_TAcctID integer, p_CombineTAccts integer)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, TAcctID integer, TAcctName varchar, IsCurrent boolean, DisplayName varchar,
+  FirstName1 varchar, LastName1 varchar, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar, UnitNumber varchar,
+  UnitAddress1 varchar, UnitAddress2 varchar, UnitCity varchar, UnitState varchar, UnitZipCode varchar, UnitUnitNumber varchar,
+  UnitLotNumber integer, Balance numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT r.UnitAccountID, r.AccountNumber::varchar, l.TAcctID, ta.TAcctName::varchar, r.IsCurrent, r.DisplayName::varchar,
+         r.FirstName1::varchar, r.LastName1::varchar, r.MailingAddress1::varchar, r.MailingAddress2::varchar, r.MailingCity::varchar,
+         r.MailingState::varchar, r.MailingZipCode::varchar, r.MailingAddressUnitNumber::varchar,
+         r.Address1::varchar, r.Address2::varchar, r.City::varchar, r.State::varchar, r.ZipCode::varchar, r.UnitNumber::varchar, r.LotNumber,
+         ua_balance(r.UnitAccountID, $2 + interval '1 day', CASE WHEN coalesce($4, 0) <> 0 THEN NULL ELSE l.TAcctID END)
+  FROM rpt_homeowner_rows r JOIN LinkClientToTransactionAccount l ON l.ClientID = r.ClientID AND NOT coalesce(l.IsDeleted, false)
+    JOIN TransactionAccounts ta ON ta.TAcctID = l.TAcctID
+  WHERE r.ClientID = $1 AND (coalesce($3, 0) = 0 OR l.TAcctID = $3)
+  ORDER BY r.AccountNumber, l.TAcctID
+$$;
+
+-- ===== Commitments (clsCommitments) and other lists of all associations =====
+
+-- ClientLockboxReport: "EXEC [GetLockboxCodeReportData]" -> each client's lockbox codes (of its lockbox posting codes).
+CREATE OR REPLACE FUNCTION GetLockboxCodeReportData()
+RETURNS TABLE (ClientID integer, ClientName varchar, ClientCode varchar, LockboxCode varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName::varchar, c.ClientCode::varchar, pc.LockboxCode::varchar
+  FROM Clients c JOIN PostingCodes pc ON pc.ClientID = c.ClientID AND NOT coalesce(pc.IsDeleted, false)
+    AND coalesce(pc.LockboxCode, '') <> ''
+  WHERE NOT c.IsDeleted ORDER BY c.ClientName, pc.LockboxCode
+$$;
+
+-- ClientClosingReport: "EXEC [RPT_ClosingPeriods]" -> each client with each of its closings (ClosingType 0 AR,
+-- 1 AP, 2 GL; a client with none has one row with no type).
+CREATE OR REPLACE FUNCTION RPT_ClosingPeriods()
+RETURNS TABLE (ClientID integer, ClientName varchar, ClientCode varchar, ClosingType integer, ClosingDate timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName::varchar, c.ClientCode::varchar, cc.ClosingType, cc.ClosingDate
+  FROM Clients c LEFT JOIN ClientClosings cc ON cc.ClientID = c.ClientID AND NOT coalesce(cc.IsDeleted, false)
+  WHERE NOT c.IsDeleted ORDER BY c.ClientName, c.ClientID, cc.ClosingType, cc.ClosingDate
+$$;
+
+-- ActiveClientUnitCountReport: "RPT_ActiveClientUnitCountData" (UserID) -> each client with its count of homes.
+CREATE OR REPLACE FUNCTION RPT_ActiveClientUnitCountData(p_UserID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, Active varchar, IsTrainingClient boolean, UnitCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName::varchar, coalesce(c.Active, CASE WHEN coalesce(c.InActive, false) THEN 'No' ELSE 'Yes' END)::varchar,
+         coalesce(c.IsTrainingClient, false),
+         (SELECT count(*)::integer FROM Units u WHERE u.ClientID = c.ClientID AND NOT u.IsDeleted AND NOT coalesce(u.InActive, false))
+  FROM Clients c WHERE NOT c.IsDeleted ORDER BY c.ClientName
+$$;
+
+-- HomeApprovedBudgetsReport: "EXEC [RPT_GetApprovedBudgetsByYear] <Year>" -> each client with its approved budget of the year.
+CREATE OR REPLACE FUNCTION RPT_GetApprovedBudgetsByYear(p_Year integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, BudgetName varchar, HasBudget boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName::varchar, b.Name::varchar, b.BudgetID IS NOT NULL
+  FROM Clients c LEFT JOIN LATERAL (SELECT * FROM Budgets x WHERE x.ClientID = c.ClientID AND x.Year = $1 AND x.Approved AND NOT x.IsDeleted
+                                    ORDER BY x.BudgetID DESC LIMIT 1) b ON true
+  WHERE NOT c.IsDeleted ORDER BY c.ClientName
+$$;
