@@ -653,3 +653,125 @@ LANGUAGE sql STABLE AS $$
                                     ORDER BY x.BudgetID DESC LIMIT 1) b ON true
   WHERE NOT c.IsDeleted ORDER BY c.ClientName
 $$;
+
+-- ===== Reports of homes and their people (pets, vehicles, contacts, keys, photos) =====
+
+-- UnitReport: "EXEC [LoadUnitReportData] <ClientID>" -> the client's homes with their current account.
+CREATE OR REPLACE FUNCTION LoadUnitReportData(p_ClientID integer) RETURNS SETOF rpt_homeowner_rows
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM rpt_homeowner_rows r WHERE r.ClientID = $1 AND r.IsCurrent ORDER BY r.LotNumber, r.UnitNumber
+$$;
+
+-- PetReport: "EXEC GetPetData <ClientID>" -> the pets of the client's homes' contacts.
+CREATE OR REPLACE FUNCTION GetPetData(p_ClientID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, Owner varchar, UnitNumber varchar, Address1 varchar, AccountNumber varchar,
+  Type varchar, Name varchar, Breed varchar, Size varchar, LicenseNumber varchar, Notes text)
+LANGUAGE sql STABLE AS $$
+  SELECT r.ClientID, r.ClientName::varchar, r.DisplayName::varchar, coalesce(nullif(r.UnitNumber, ''), r.Address1)::varchar, r.Address1::varchar,
+         r.AccountNumber::varchar, p.Type::varchar, p.Name::varchar, p.Breed::varchar, p.Size::varchar, p.LicenseNumber::varchar, p.Notes::text
+  FROM Pets p JOIN contact_rows cr ON cr.ContactID = p.ContactID JOIN rpt_homeowner_rows r ON r.UnitAccountID = cr.UnitAccountID
+  WHERE r.ClientID = $1 AND NOT p.IsDeleted AND r.IsCurrent ORDER BY r.LotNumber, r.UnitNumber, p.Name
+$$;
+
+-- OwnerRosterReport, VehicleReport: "EXEC GetVehicleReportData <ClientID>" -> the vehicles of the client's current accounts.
+CREATE OR REPLACE FUNCTION GetVehicleReportData(p_ClientID integer)
+RETURNS TABLE (VehicleID integer, UnitID integer, UnitNumber varchar, Address1 varchar, DisplayName varchar, IsOwner boolean,
+  PrimaryUserName varchar, ParkingSpace varchar, Vehicle varchar, Make varchar, Model varchar, Year varchar, Color varchar,
+  License varchar, Sticker varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT v.VehicleID, r.UnitID, coalesce(nullif(r.UnitNumber, ''), r.Address1)::varchar, r.Address1::varchar, r.DisplayName::varchar, r.IsOwner,
+         v.PrimaryUserName::varchar, v.ParkingSpace::varchar, trim(concat_ws(' ', v.Year, v.Color, v.Make, v.Model))::varchar,
+         v.Make::varchar, v.Model::varchar, v.Year::varchar, v.Color::varchar, v.License::varchar, v.Sticker::varchar
+  FROM Vehicles v JOIN rpt_homeowner_rows r ON r.UnitAccountID = v.UnitAccountID
+  WHERE r.ClientID = $1 AND NOT v.IsDeleted AND r.IsCurrent ORDER BY r.LotNumber, r.UnitNumber, v.VehicleID
+$$;
+
+-- OwnerRosterReport: "EXEC [RPT_GetOwnerRosterReportData] <ClientID>, <EndDate>" -> each home with its owner and its renter
+-- as of the date (addresses, e-mail, first phone).
+CREATE OR REPLACE FUNCTION RPT_GetOwnerRosterReportData(p_ClientID integer, p_EndDate timestamp)
+RETURNS TABLE (UnitID integer, UnitUnitNumber varchar, IsRenter boolean,
+  OwnerDisplayName varchar, OwnerAddress1 varchar, OwnerAddress2 varchar, OwnerCity varchar, OwnerState varchar, OwnerZipCode varchar,
+  OwnerEmail varchar, OwnerAreaCode varchar, OwnerPhone varchar, OwnerExt varchar, OwnerPhoneType varchar,
+  RenterDisplayName varchar, RenterAddress1 varchar, RenterAddress2 varchar, RenterCity varchar, RenterState varchar, RenterZipCode varchar,
+  RenterAreaCode varchar, RenterPhone varchar, RenterExt varchar, RenterPhoneType varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT r.UnitID, coalesce(nullif(r.UnitNumber, ''), r.Address1)::varchar, rt.ContactID IS NOT NULL,
+         r.DisplayName::varchar, r.MailingAddress1::varchar, r.MailingAddress2::varchar, r.MailingCity::varchar, r.MailingState::varchar,
+         r.MailingZipCode::varchar, r.Email::varchar, op.AreaCode::varchar, op.Number::varchar, op.Extension::varchar, op.PhoneType::varchar,
+         rt.DisplayName::varchar, rt.Address1::varchar, rt.Address2::varchar, rt.City::varchar, rt.State::varchar, rt.ZipCode::varchar,
+         rp.AreaCode::varchar, rp.Number::varchar, rp.Extension::varchar, rp.PhoneType::varchar
+  FROM rpt_homeowner_rows r
+    LEFT JOIN LATERAL (SELECT p.AreaCode, p.Number, p.Extension, pt.PhoneType FROM LinkPhone lp JOIN Phones p ON p.PhoneID = lp.PhoneID AND NOT p.IsDeleted
+                       LEFT JOIN PhoneTypes pt ON pt.PhoneTypeID = p.PhoneTypeID
+                       WHERE lp.RefType = 24 AND lp.RefID = r.ContactID ORDER BY p.IsPrimary DESC, p.PhoneID LIMIT 1) op ON true
+    LEFT JOIN LATERAL (SELECT c.* FROM LinkContactToUnitAccount l JOIN Contacts c ON c.ContactID = l.ContactID AND NOT c.IsDeleted
+                       WHERE l.UnitAccountID = r.UnitAccountID AND l.IsRenter AND NOT l.IsDeleted
+                         AND (l.RentalEndDate IS NULL OR l.RentalEndDate >= $2) ORDER BY l.UnitAccountContactID LIMIT 1) rt ON true
+    LEFT JOIN LATERAL (SELECT p.AreaCode, p.Number, p.Extension, pt.PhoneType FROM LinkPhone lp JOIN Phones p ON p.PhoneID = lp.PhoneID AND NOT p.IsDeleted
+                       LEFT JOIN PhoneTypes pt ON pt.PhoneTypeID = p.PhoneTypeID
+                       WHERE lp.RefType = 24 AND lp.RefID = rt.ContactID ORDER BY p.IsPrimary DESC, p.PhoneID LIMIT 1) rp ON true
+  WHERE r.ClientID = $1 AND r.StartDate <= $2 AND (r.EndDate IS NULL OR r.EndDate >= $2 OR r.IsCurrent)
+  ORDER BY r.LotNumber, r.UnitNumber
+$$;
+
+-- EmergencyContactReport: "EXEC [LoadEmergencyContactReportData] <ClientID>" -> the emergency contacts of the current accounts.
+CREATE OR REPLACE FUNCTION LoadEmergencyContactReportData(p_ClientID integer)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, UnitNumber varchar, Address1 varchar, Name varchar, Relationship varchar,
+  PrimaryPhone varchar, SecondaryPhone varchar, Email varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT r.UnitAccountID, r.AccountNumber::varchar, coalesce(nullif(r.UnitNumber, ''), r.Address1)::varchar, r.Address1::varchar, e.Name::varchar,
+         e.Relationship::varchar, e.PrimaryPhone::varchar, e.SecondaryPhone::varchar, e.Email::varchar
+  FROM EmergencyContacts e JOIN rpt_homeowner_rows r ON r.UnitAccountID = e.UnitAccountID
+  WHERE r.ClientID = $1 AND NOT e.IsDeleted AND r.IsCurrent ORDER BY r.LotNumber, r.UnitNumber, e.DisplayOrder
+$$;
+
+-- ParkingReport: "EXEC [LoadParkingReportData] <ClientID>" -> each current home's parking spaces, owner and renter with phones.
+CREATE OR REPLACE FUNCTION LoadParkingReportData(p_ClientID integer)
+RETURNS TABLE (UnitID integer, UnitNumber varchar, ParkingSpaces varchar, DisplayName varchar, HomePhone varchar, CellPhone varchar,
+  RenterDisplayName varchar, RenterHomePhone varchar, RenterCellPhone varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT o.UnitID, o.UnitUnitNumber, u.ParkingSpaces::varchar, o.OwnerDisplayName, o.OwnerPhone,
+         (SELECT p.Number FROM LinkPhone lp JOIN Phones p ON p.PhoneID = lp.PhoneID AND NOT p.IsDeleted JOIN PhoneTypes pt ON pt.PhoneTypeID = p.PhoneTypeID
+          WHERE lp.RefType = 24 AND lp.RefID = r.ContactID AND pt.PhoneType ILIKE '%cell%' LIMIT 1)::varchar,
+         o.RenterDisplayName, o.RenterPhone, NULL::varchar
+  FROM RPT_GetOwnerRosterReportData($1, LOCALTIMESTAMP) o JOIN Units u ON u.UnitID = o.UnitID
+    JOIN rpt_homeowner_rows r ON r.UnitID = o.UnitID AND r.IsCurrent
+$$;
+
+-- PassBadgeKeyReport: "EXEC [GetPassBadgeKeyReportDataByType] <ClientID>, <TypeID>" -> the passes, badges and keys of that
+-- type (0: all) issued for the client's accounts.
+CREATE OR REPLACE FUNCTION GetPassBadgeKeyReportDataByType(p_ClientID integer, p_TypeID integer)
+RETURNS TABLE (PBKID integer, UnitID integer, Address varchar, LotNumber integer, IsCurrent boolean, PrimaryOwner varchar, PBKType varchar,
+  SerialNumber varchar, IssuedTo varchar, IsOwner boolean, IssuedDate timestamp, Expires timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT k.PBKID, r.UnitID, trim(concat_ws(' ', r.UnitNumber, r.Address1))::varchar, r.LotNumber, r.IsCurrent, r.DisplayName::varchar,
+         t.TypeName::varchar, k.SerialNumber::varchar, k.IssuedTo::varchar, coalesce(k.IssuedTo = r.DisplayName, false), k.IssuedDate, k.Expires
+  FROM PassBadgeKeys k JOIN rpt_homeowner_rows r ON r.UnitAccountID = k.UnitAccountID
+    LEFT JOIN PassBadgeKeyTypes t ON t.TypeID = k.Type
+  WHERE r.ClientID = $1 AND NOT k.IsDeleted AND (coalesce($2, 0) = 0 OR k.Type = $2)
+  ORDER BY r.LotNumber, r.UnitNumber, r.UnitID, k.PBKID
+$$;
+
+-- DriveOrderList: "EXEC LoadDriveOrderData <GroupID>" -> the group's homes in drive order with their owner and whether
+-- they have open violations (Compliance) or open work orders (Maintenance).
+CREATE OR REPLACE FUNCTION LoadDriveOrderData(p_GroupID integer)
+RETURNS TABLE (UnitID integer, DriveOrder integer, LotNumber integer, Address varchar, DisplayName varchar, Compliance integer, Maintenance integer)
+LANGUAGE sql STABLE AS $$
+  SELECT u.UnitID, u.DriveOrder, u.LotNumber, trim(concat_ws(' ', u.UnitNumber, u.Address1))::varchar, r.DisplayName::varchar,
+         (SELECT count(*)::integer FROM Violations v WHERE v.UnitID = u.UnitID AND NOT v.IsDeleted AND v.Status NOT IN (1, 3)),
+         (SELECT count(*)::integer FROM MaintenanceProblems m WHERE m.RefType = 1 AND m.RefID = u.UnitID AND NOT m.IsDeleted AND m.Status <> 1)
+  FROM Units u LEFT JOIN rpt_homeowner_rows r ON r.UnitID = u.UnitID AND r.IsCurrent
+  WHERE u.GroupID = $1 AND NOT u.IsDeleted ORDER BY u.DriveOrder, u.LotNumber, u.UnitNumber
+$$;
+
+-- UnitPhotoReport: "EXEC [RPT_UnitPhotoReport] <ClientID>, <ShowAllUnits 1/0>" -> the client's homes with their count of photos
+-- (only those with photos unless all are asked for).
+CREATE OR REPLACE FUNCTION RPT_UnitPhotoReport(p_ClientID integer, p_ShowAllUnits integer)
+RETURNS TABLE (UnitID integer, UnitNumber varchar, LotNumber integer, Address1 varchar, Address2 varchar, Count integer)
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM (
+    SELECT u.UnitID, u.UnitNumber::varchar, u.LotNumber, u.Address1::varchar, u.Address2::varchar,
+           (SELECT count(*)::integer FROM PicRecs p WHERE p.RefType = 1 AND p.RefID = u.UnitID AND NOT p.IsDeleted) AS Count
+    FROM Units u WHERE u.ClientID = $1 AND NOT u.IsDeleted) x
+  WHERE coalesce($2, 0) <> 0 OR x.Count > 0 ORDER BY x.LotNumber, x.UnitNumber
+$$;
