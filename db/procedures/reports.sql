@@ -775,3 +775,70 @@ LANGUAGE sql STABLE AS $$
     FROM Units u WHERE u.ClientID = $1 AND NOT u.IsDeleted) x
   WHERE coalesce($2, 0) <> 0 OR x.Count > 0 ORDER BY x.LotNumber, x.UnitNumber
 $$;
+
+-- ===== ACH reports =====
+
+-- ACHReport: "EXEC [GetACHReportData] <ClientID>, <Recurring>, <Manual>, <OneTime>, <Active>, <Inactive> (1/0), <UserID>" -> the
+-- client's ACH payment plans of the kinds asked for, with the bank account of their definition.
+CREATE OR REPLACE FUNCTION GetACHReportData(p_ClientID integer, p_Recurring integer, p_Manual integer, p_OneTime integer,
+  p_Active integer, p_Inactive integer, p_UserID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, UnitAccountID integer, AccountNumber varchar, IsCurrent boolean, Name varchar,
+  PlanName varchar, Address1 varchar, RoutingNumber varchar, BankAccountNumber varchar, StartDate timestamp, EndDate timestamp,
+  Recurring boolean, Manual boolean, OneTime boolean, Active boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT r.ClientID, r.ClientName::varchar, r.UnitAccountID, r.AccountNumber::varchar, r.IsCurrent, coalesce(d.Name, r.DisplayName)::varchar,
+         p.Name::varchar, trim(concat_ws(' ', r.UnitNumber, r.Address1))::varchar, d.RoutingNumber::varchar, d.AccountNumber::varchar,
+         p.StartDate, p.EndDate, coalesce(p.PaymentPlanType, 0) = 0 AND NOT coalesce(p.IsManual, false), coalesce(p.IsManual, false),
+         coalesce(p.PaymentPlanType, 0) = 1, coalesce(p.IsActive, false)
+  FROM ACHPaymentPlans p JOIN ACHDefinitions d ON d.ACHDefinitionID = p.ACHDefinitionID
+    JOIN rpt_homeowner_rows r ON r.UnitAccountID = p.UnitAccountID
+  WHERE r.ClientID = $1 AND NOT p.IsDeleted
+    AND ((coalesce($2, 0) <> 0 AND coalesce(p.PaymentPlanType, 0) = 0 AND NOT coalesce(p.IsManual, false))
+      OR (coalesce($3, 0) <> 0 AND coalesce(p.IsManual, false)) OR (coalesce($4, 0) <> 0 AND coalesce(p.PaymentPlanType, 0) = 1))
+    AND ((coalesce($5, 0) <> 0 AND coalesce(p.IsActive, false)) OR (coalesce($6, 0) <> 0 AND NOT coalesce(p.IsActive, false)))
+  ORDER BY r.AccountNumber, p.StartDate
+$$;
+
+-- AchAndCynoViaScheduledPaymentReport: "EXEC [GetHomeOwnersRecurringACHByClient] <ClientID>, <IncludeInactiveOwners>" -> the
+-- client's accounts with an active recurring ACH plan (prior owners' too when asked).
+CREATE OR REPLACE FUNCTION GetHomeOwnersRecurringACHByClient(p_ClientID integer, p_IncludeInactiveOwners integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, UnitAccountID integer, AccountNumber varchar, HomeownerName varchar, IsCurrent boolean, EndDate timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT DISTINCT r.ClientID, r.ClientName::varchar, r.UnitAccountID, r.AccountNumber::varchar, r.DisplayName::varchar, r.IsCurrent, r.EndDate
+  FROM ACHPaymentPlans p JOIN rpt_homeowner_rows r ON r.UnitAccountID = p.UnitAccountID
+  WHERE r.ClientID = $1 AND NOT p.IsDeleted AND coalesce(p.IsActive, false) AND (r.IsCurrent OR coalesce($2, 0) <> 0)
+  ORDER BY 4
+$$;
+
+-- ACHPendingPaymentReport: "EXEC [GetPendingACHBatchReport] <ACHBatchID>" -> the homeowner payments of the batch.
+CREATE OR REPLACE FUNCTION GetPendingACHBatchReport(p_ACHBatchID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, AccountNumber varchar, PriorAccountNumber varchar, LotNumber integer, UnitNumber varchar,
+  DisplayName varchar, Address1 varchar, RoutingNumber varchar, BankAccountNumber varchar, PostingDate timestamp, Amount numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT r.ClientID, r.ClientName::varchar, r.AccountNumber::varchar, r.PriorAccountNumber::varchar, r.LotNumber, r.UnitNumber::varchar,
+         r.DisplayName::varchar, r.Address1::varchar, d.RoutingNumber::varchar, d.AccountNumber::varchar, b.PostingDate, b.Amount
+  FROM ACHBatchPayments b JOIN rpt_homeowner_rows r ON r.UnitAccountID = b.UnitAccountID
+    LEFT JOIN ACHDefinitions d ON d.ACHDefinitionID = b.ACHDefinitionID
+  WHERE b.ACHBatchID = $1 AND NOT b.IsDeleted ORDER BY r.ClientName, r.ClientID, r.AccountNumber
+$$;
+
+-- OutgoingACHPendingPaymentReport: "EXEC [GetPendingOutgoingACHBatchReport] <ACHBatchID>" -> the payments to payees of the batch.
+CREATE OR REPLACE FUNCTION GetPendingOutgoingACHBatchReport(p_ACHBatchID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, PayeeName varchar, PostingDate timestamp, Amount numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT i.ClientID, c.ClientName::varchar, coalesce(p.PayeeName, ap_payeename(i.PayeeType, i.PayeeID))::varchar,
+         coalesce(p.PaymentDate, b.ACHBatchDate), i.Amount
+  FROM PaymentACHBatchItems i JOIN PaymentACHBatch b ON b.ACHBatchID = i.ACHBatchID JOIN Clients c ON c.ClientID = i.ClientID
+    LEFT JOIN Payments p ON p.PaymentID = i.PaymentID
+  WHERE i.ACHBatchID = $1 AND NOT i.IsDeleted ORDER BY c.ClientName, i.ClientID
+$$;
+
+-- ACHBatchRun: "REPORTS_ACHBatchRun" (StartDate, EndDate) -> each client's homeowner ACH batches of the period: count and total.
+CREATE OR REPLACE FUNCTION REPORTS_ACHBatchRun(p_StartDate timestamp, p_EndDate timestamp)
+RETURNS TABLE (ClientName varchar, ACHBatchDate timestamp, Committed boolean, Transactions integer, Total numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientName::varchar, b.ACHBatchDate, coalesce(b.Committed, false), count(*)::integer, sum(p.Amount)
+  FROM ACHBatch b JOIN ACHBatchPayments p ON p.ACHBatchID = b.ACHBatchID AND NOT p.IsDeleted JOIN Clients c ON c.ClientID = p.ClientID
+  WHERE NOT b.IsDeleted AND b.ACHBatchDate BETWEEN $1 AND $2
+  GROUP BY c.ClientName, b.ACHBatchID, b.ACHBatchDate, b.Committed ORDER BY b.ACHBatchDate, c.ClientName
+$$;
