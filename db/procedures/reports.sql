@@ -842,3 +842,129 @@ LANGUAGE sql STABLE AS $$
   WHERE NOT b.IsDeleted AND b.ACHBatchDate BETWEEN $1 AND $2
   GROUP BY c.ClientName, b.ACHBatchID, b.ACHBatchDate, b.Committed ORDER BY b.ACHBatchDate, c.ClientName
 $$;
+
+-- ===== Violation and work order reports, fines, the knowledge base's use =====
+
+-- ViolationReport: "EXEC ViolationsReport <UnitID>, <GroupID>, <ClientID>, <DivisionID>, <AllExceptClosed>, <AwaitingPrinting>, <Open>,
+-- <PastDue>, <Monitored>, <Closed>, <ByPassed>, <AllDates> (1/0), <DateStart>, <DateEnd>, <InspectorID>, <KBCatID>, <KBItemID>,
+-- <DateFromOption>, <RefID>, <ShowInactiveClients>, <ShowNonBoardOK> (1/0), <SortOrder 0 asc / 1 desc>" -> the violations that pass
+-- the filters (0 in an ID: any), with their home, owner, category and item, last action and notes. Status: 0 open, 1 closed,
+-- 2 monitored, 3 cancelled, 4 past due; the dates are the violation's (DateFromOption 3: its closing).
+CREATE OR REPLACE FUNCTION ViolationsReport(p_UnitID integer, p_GroupID integer, p_ClientID integer, p_DivisionID integer,
+  p_AllExceptClosed integer, p_AwaitingPrinting integer, p_Open integer, p_PastDue integer, p_Monitored integer, p_Closed integer,
+  p_ByPassed integer, p_AllDates integer, p_DateStart timestamp, p_DateEnd timestamp, p_InspectorID integer, p_KBCatID integer,
+  p_KBItemID integer, p_DateFromOption integer, p_RefID integer, p_ShowInactiveClients integer, p_ShowNonBoardOK integer, p_SortOrder integer)
+RETURNS TABLE (ViolationID integer, ViolationNumber varchar, ViolationDate timestamp, DueDate timestamp, Status integer, ClientID integer,
+  ClientName varchar, GroupName varchar, UnitID integer, UnitNumber varchar, Address varchar, DisplayName varchar, PreferredLanguage varchar,
+  CategoryName varchar, ItemName varchar, RequiredAction text, AllNotes text)
+LANGUAGE sql STABLE AS $$
+  SELECT v.ViolationID, coalesce(v.ViolationNumber, v.ViolationID::text)::varchar, v.ViolationDate, NULL::timestamp, v.Status, v.ClientID,
+         c.ClientName::varchar, g.GroupName::varchar, v.UnitID, u.UnitNumber::varchar, u.Address1::varchar, r.DisplayName::varchar,
+         (SELECT lg.Name FROM Contacts ct JOIN Languages lg ON lg.LanguageID = ct.PreferredLanguageID WHERE ct.ContactID = r.ContactID)::varchar,
+         k.CategoryName::varchar, i.ItemName::varchar, coalesce(v.RequiredAction, i.RequiredAction)::text,
+         (SELECT string_agg(n.Note, E'\n' ORDER BY n.NoteDate) FROM Notes n WHERE n.RefType = 5 AND n.RefID = v.ViolationID AND NOT n.IsDeleted)
+  FROM Violations v JOIN Clients c ON c.ClientID = v.ClientID
+    LEFT JOIN Units u ON u.UnitID = v.UnitID LEFT JOIN Groups g ON g.GroupID = coalesce(v.GroupID, u.GroupID)
+    LEFT JOIN rpt_homeowner_rows r ON r.UnitAccountID = v.UnitAccountID
+    LEFT JOIN KBCategories k ON k.KBCatID = v.KBCatID LEFT JOIN KBItems i ON i.KBItemID = v.KBItemID
+  WHERE NOT v.IsDeleted
+    AND (coalesce($1, 0) = 0 OR v.UnitID = $1) AND (coalesce($2, 0) = 0 OR coalesce(v.GroupID, u.GroupID) = $2)
+    AND (coalesce($3, 0) = 0 OR v.ClientID = $3) AND (coalesce($4, 0) = 0 OR c.DivisionID = $4)
+    AND (coalesce($20, 0) <> 0 OR NOT coalesce(c.InActive, false))
+    AND ((coalesce($5, 0) <> 0 AND v.Status <> 1) OR (coalesce($6, 0) <> 0 AND coalesce(v.Print, false))
+      OR (coalesce($7, 0) <> 0 AND v.Status = 0) OR (coalesce($8, 0) <> 0 AND v.Status = 4)
+      OR (coalesce($9, 0) <> 0 AND v.Status = 2) OR (coalesce($10, 0) <> 0 AND v.Status = 1))
+    AND (coalesce($12, 0) <> 0 OR CASE WHEN $18 = 3 THEN v.ClosedDate ELSE v.ViolationDate END BETWEEN $13 AND $14)
+    AND (coalesce($15, 0) = 0 OR v.InspectorID = $15) AND (coalesce($16, 0) = 0 OR v.KBCatID = $16)
+    AND (coalesce($17, 0) = 0 OR v.KBItemID = $17) AND (coalesce($19, 0) = 0 OR v.UnitAccountID = $19)
+  ORDER BY CASE WHEN coalesce($22, 1) = 0 THEN v.ViolationDate END, v.ViolationDate DESC, v.ViolationID
+$$;
+
+-- MaintenanceReport: "EXEC MaintenanceReport <RefType>, <RefID>, <GroupID>, <ClientID>, <DivisionID>, <All>, <AwaitingPrinting>, <Open>,
+-- <PastDue>, <Monitored>, <ServiceRequests>, <Closed>, <AllDates> (1/0), <DateStart>, <DateEnd>, <InspectorID>, <KBCatID>, <KBItemID>,
+-- <VendorID>, <Invoiced>, <AssignedTo>, <DateFromCreated 1/0>, <UserID>, <ShowInactiveClients 1/0>, <SortOrder>" -> the work orders
+-- that pass the filters (0 in an ID: any), with their home or common area, owner, category, item and vendor.
+CREATE OR REPLACE FUNCTION MaintenanceReport(p_RefType integer, p_RefID integer, p_GroupID integer, p_ClientID integer, p_DivisionID integer,
+  p_All integer, p_AwaitingPrinting integer, p_Open integer, p_PastDue integer, p_Monitored integer, p_ServiceRequests integer, p_Closed integer,
+  p_AllDates integer, p_DateStart timestamp, p_DateEnd timestamp, p_InspectorID integer, p_KBCatID integer, p_KBItemID integer,
+  p_VendorID integer, p_Invoiced integer, p_AssignedTo integer, p_DateFromCreated integer, p_UserID integer, p_ShowInactiveClients integer,
+  p_SortOrder integer)
+RETURNS TABLE (ProblemID integer, WorkOrderNumber varchar, ProblemDate timestamp, Status integer, ClientID integer, ClientName varchar,
+  GroupID integer, GroupName varchar, RefType integer, RefID integer, UnitNumber varchar, LotNumber integer, UnitAddress varchar,
+  DisplayName varchar, IsCurrent boolean, CommonArea varchar, CommonAreaDescription text, CategoryName varchar, ItemName varchar, Vendor varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT m.ProblemID, coalesce(m.WorkOrderNumber, m.ProblemID::text)::varchar, m.ProblemDate, m.Status, m.ClientID, c.ClientName::varchar,
+         m.GroupID, g.GroupName::varchar, m.RefType, m.RefID, u.UnitNumber::varchar, u.LotNumber, u.Address1::varchar, r.DisplayName::varchar,
+         coalesce(r.IsCurrent, true), ca.Name::varchar, ca.Description::text, k.CategoryName::varchar, i.ItemName::varchar,
+         (SELECT v.VendorName FROM Vendors v WHERE v.VendorID = m.VendorID)::varchar
+  FROM MaintenanceProblems m JOIN Clients c ON c.ClientID = m.ClientID LEFT JOIN Groups g ON g.GroupID = m.GroupID
+    LEFT JOIN Units u ON m.RefType = 1 AND u.UnitID = m.RefID
+    LEFT JOIN rpt_homeowner_rows r ON r.UnitID = u.UnitID AND r.IsCurrent
+    LEFT JOIN CommonAreas ca ON m.RefType <> 1 AND ca.CommonAreaID = m.RefID
+    LEFT JOIN KBCategories k ON k.KBCatID = m.KBCatID LEFT JOIN KBItems i ON i.KBItemID = m.KBItemID
+  WHERE NOT m.IsDeleted
+    AND (coalesce($2, 0) = 0 OR (m.RefType = $1 AND m.RefID = $2)) AND (coalesce($3, 0) = 0 OR m.GroupID = $3)
+    AND (coalesce($4, 0) = 0 OR m.ClientID = $4) AND (coalesce($5, 0) = 0 OR c.DivisionID = $5)
+    AND (coalesce($24, 0) <> 0 OR NOT coalesce(c.InActive, false))
+    AND (coalesce($6, 0) <> 0 OR (coalesce($7, 0) <> 0 AND coalesce(m.Print, false))
+      OR (coalesce($8, 0) <> 0 AND m.Status = 0) OR (coalesce($9, 0) <> 0 AND m.Status = 0 AND m.DeadlineDate < LOCALTIMESTAMP)
+      OR (coalesce($10, 0) <> 0 AND m.Status = 2) OR (coalesce($11, 0) <> 0 AND m.Status = 3) OR (coalesce($12, 0) <> 0 AND m.Status = 1))
+    AND (coalesce($13, 0) <> 0 OR m.ProblemDate BETWEEN $14 AND $15)
+    AND (coalesce($16, 0) = 0 OR m.InspectorID = $16) AND (coalesce($17, 0) = 0 OR m.KBCatID = $17)
+    AND (coalesce($18, 0) = 0 OR m.KBItemID = $18) AND (coalesce($19, 0) = 0 OR m.VendorID = $19)
+    AND (coalesce($21, 0) = 0 OR m.AssignedTo = $21)
+  ORDER BY CASE WHEN coalesce($25, 1) = 0 THEN m.ProblemDate END, m.ProblemDate DESC, m.ProblemID
+$$;
+
+-- FineReport (Reports.vb): "EXEC GetFineReportData <ClientID>, <StartDate>, <EndDate>, <UserID>" -> the fines of the period on the
+-- client's violations.
+CREATE OR REPLACE FUNCTION GetFineReportData(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp, p_UserID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, GroupName varchar, ViolationNumber varchar, FineDate timestamp, Amount numeric,
+  DisplayName varchar, LotNumber integer, UnitNumber varchar, Address1 varchar, CategoryName varchar, ItemName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT v.ClientID, c.ClientName::varchar, g.GroupName::varchar, coalesce(v.ViolationNumber, v.ViolationID::text)::varchar, f.FineDate, f.Amount,
+         r.DisplayName::varchar, u.LotNumber, u.UnitNumber::varchar, u.Address1::varchar, k.CategoryName::varchar, i.ItemName::varchar
+  FROM Fines f JOIN Violations v ON v.ViolationID = f.ViolationID AND NOT v.IsDeleted JOIN Clients c ON c.ClientID = v.ClientID
+    LEFT JOIN Units u ON u.UnitID = v.UnitID LEFT JOIN Groups g ON g.GroupID = coalesce(v.GroupID, u.GroupID)
+    LEFT JOIN rpt_homeowner_rows r ON r.UnitAccountID = v.UnitAccountID
+    LEFT JOIN KBCategories k ON k.KBCatID = v.KBCatID LEFT JOIN KBItems i ON i.KBItemID = v.KBItemID
+  WHERE (coalesce($1, 0) = 0 OR v.ClientID = $1) AND NOT f.IsDeleted AND f.FineDate BETWEEN $2 AND $3
+  ORDER BY c.ClientName, u.LotNumber, u.UnitNumber, f.FineDate
+$$;
+
+-- KnowledgeBaseDetailedReport: "EXEC [RPT_GetKBCatStats] <ClientID>, <ShowViolation>, <ShowMaint>, <ShowInactive>, <AllTime> (1/0),
+-- <StartDate>, <EndDate>" -> each knowledge base category with how often the client's violations and/or work orders used it.
+CREATE OR REPLACE FUNCTION RPT_GetKBCatStats(p_ClientID integer, p_ShowViolation integer, p_ShowMaint integer, p_ShowInactive integer,
+  p_AllTime integer, p_StartDate timestamp, p_EndDate timestamp)
+RETURNS TABLE (KBCatID integer, CategoryName varchar, Inactive boolean, Count integer, LastUsedDate timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT k.KBCatID, k.CategoryName::varchar, coalesce(k.Inactive, false), count(x.d)::integer, max(x.d)
+  FROM KBCategories k LEFT JOIN (
+      SELECT v.KBCatID, v.ViolationDate AS d FROM Violations v
+      WHERE coalesce($2, 0) <> 0 AND NOT v.IsDeleted AND (coalesce($1, 0) = 0 OR v.ClientID = $1)
+        AND (coalesce($5, 0) <> 0 OR v.ViolationDate BETWEEN $6 AND $7)
+      UNION ALL
+      SELECT m.KBCatID, m.ProblemDate FROM MaintenanceProblems m
+      WHERE coalesce($3, 0) <> 0 AND NOT m.IsDeleted AND (coalesce($1, 0) = 0 OR m.ClientID = $1)
+        AND (coalesce($5, 0) <> 0 OR m.ProblemDate BETWEEN $6 AND $7)) x ON x.KBCatID = k.KBCatID
+  WHERE NOT k.IsDeleted AND (coalesce($4, 0) <> 0 OR NOT coalesce(k.Inactive, false))
+  GROUP BY k.KBCatID, k.CategoryName, k.Inactive ORDER BY k.CategoryName
+$$;
+
+-- KnowledgeBaseDetailedReport: "EXEC [RPT_GetKBItemStats] ..." (the same parameters) -> each item, by category, with its use.
+CREATE OR REPLACE FUNCTION RPT_GetKBItemStats(p_ClientID integer, p_ShowViolation integer, p_ShowMaint integer, p_ShowInactive integer,
+  p_AllTime integer, p_StartDate timestamp, p_EndDate timestamp)
+RETURNS TABLE (KBItemID integer, KBCatID integer, ItemName varchar, Inactive boolean, Count integer, LastUsedDate timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT i.KBItemID, i.KBCatID, i.ItemName::varchar, coalesce(i.Inactive, false), count(x.d)::integer, max(x.d)
+  FROM KBItems i LEFT JOIN (
+      SELECT v.KBItemID, v.ViolationDate AS d FROM Violations v
+      WHERE coalesce($2, 0) <> 0 AND NOT v.IsDeleted AND (coalesce($1, 0) = 0 OR v.ClientID = $1)
+        AND (coalesce($5, 0) <> 0 OR v.ViolationDate BETWEEN $6 AND $7)
+      UNION ALL
+      SELECT m.KBItemID, m.ProblemDate FROM MaintenanceProblems m
+      WHERE coalesce($3, 0) <> 0 AND NOT m.IsDeleted AND (coalesce($1, 0) = 0 OR m.ClientID = $1)
+        AND (coalesce($5, 0) <> 0 OR m.ProblemDate BETWEEN $6 AND $7)) x ON x.KBItemID = i.KBItemID
+  WHERE NOT i.IsDeleted AND (coalesce($4, 0) <> 0 OR NOT coalesce(i.Inactive, false))
+  GROUP BY i.KBItemID, i.KBCatID, i.ItemName, i.Inactive ORDER BY i.ItemName
+$$;
