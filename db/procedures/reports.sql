@@ -457,7 +457,7 @@ LANGUAGE sql STABLE AS $$
          ps.Status::varchar
   FROM MaintenanceProblems m LEFT JOIN KBCategories k ON k.KBCatID = m.KBCatID
     LEFT JOIN ProblemStatuses ps ON ps.StatusID = m.ProblemStatusID
-    LEFT JOIN Units u ON u.UnitID = m.RefID AND m.RefType = 1
+    LEFT JOIN Units u ON u.UnitID = m.RefID AND m.RefType = 3
   WHERE m.ClientID = $1 AND NOT m.IsDeleted AND m.ProblemDate BETWEEN $3 AND $4
   ORDER BY m.ProblemDate, m.ProblemID
 $$;
@@ -759,7 +759,7 @@ RETURNS TABLE (UnitID integer, DriveOrder integer, LotNumber integer, Address va
 LANGUAGE sql STABLE AS $$
   SELECT u.UnitID, u.DriveOrder, u.LotNumber, trim(concat_ws(' ', u.UnitNumber, u.Address1))::varchar, r.DisplayName::varchar,
          (SELECT count(*)::integer FROM Violations v WHERE v.UnitID = u.UnitID AND NOT v.IsDeleted AND v.Status NOT IN (1, 3)),
-         (SELECT count(*)::integer FROM MaintenanceProblems m WHERE m.RefType = 1 AND m.RefID = u.UnitID AND NOT m.IsDeleted AND m.Status <> 1)
+         (SELECT count(*)::integer FROM MaintenanceProblems m WHERE m.RefType = 3 AND m.RefID = u.UnitID AND NOT m.IsDeleted AND m.Status <> 1)
   FROM Units u LEFT JOIN rpt_homeowner_rows r ON r.UnitID = u.UnitID AND r.IsCurrent
   WHERE u.GroupID = $1 AND NOT u.IsDeleted ORDER BY u.DriveOrder, u.LotNumber, u.UnitNumber
 $$;
@@ -771,7 +771,7 @@ RETURNS TABLE (UnitID integer, UnitNumber varchar, LotNumber integer, Address1 v
 LANGUAGE sql STABLE AS $$
   SELECT * FROM (
     SELECT u.UnitID, u.UnitNumber::varchar, u.LotNumber, u.Address1::varchar, u.Address2::varchar,
-           (SELECT count(*)::integer FROM PicRecs p WHERE p.RefType = 1 AND p.RefID = u.UnitID AND NOT p.IsDeleted) AS Count
+           (SELECT count(*)::integer FROM PicRecs p WHERE p.RefType = 3 AND p.RefID = u.UnitID AND NOT p.IsDeleted) AS Count
     FROM Units u WHERE u.ClientID = $1 AND NOT u.IsDeleted) x
   WHERE coalesce($2, 0) <> 0 OR x.Count > 0 ORDER BY x.LotNumber, x.UnitNumber
 $$;
@@ -898,9 +898,9 @@ LANGUAGE sql STABLE AS $$
          coalesce(r.IsCurrent, true), ca.Name::varchar, ca.Description::text, k.CategoryName::varchar, i.ItemName::varchar,
          (SELECT v.VendorName FROM Vendors v WHERE v.VendorID = m.VendorID)::varchar
   FROM MaintenanceProblems m JOIN Clients c ON c.ClientID = m.ClientID LEFT JOIN Groups g ON g.GroupID = m.GroupID
-    LEFT JOIN Units u ON m.RefType = 1 AND u.UnitID = m.RefID
+    LEFT JOIN Units u ON m.RefType = 3 AND u.UnitID = m.RefID
     LEFT JOIN rpt_homeowner_rows r ON r.UnitID = u.UnitID AND r.IsCurrent
-    LEFT JOIN CommonAreas ca ON m.RefType <> 1 AND ca.CommonAreaID = m.RefID
+    LEFT JOIN CommonAreas ca ON m.RefType = 4 AND ca.CommonAreaID = m.RefID
     LEFT JOIN KBCategories k ON k.KBCatID = m.KBCatID LEFT JOIN KBItems i ON i.KBItemID = m.KBItemID
   WHERE NOT m.IsDeleted
     AND (coalesce($2, 0) = 0 OR (m.RefType = $1 AND m.RefID = $2)) AND (coalesce($3, 0) = 0 OR m.GroupID = $3)
