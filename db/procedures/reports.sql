@@ -968,3 +968,79 @@ LANGUAGE sql STABLE AS $$
   WHERE NOT i.IsDeleted AND (coalesce($4, 0) <> 0 OR NOT coalesce(i.Inactive, false))
   GROUP BY i.KBItemID, i.KBCatID, i.ItemName, i.Inactive ORDER BY i.ItemName
 $$;
+
+-- ===== Homeowner activity (HomeOwnerActivityReport, HomeownerActivityReportDetail and their cost center forms) =====
+
+-- An AR transaction's kind in the activity reports: 0 charge, 1 payment, 2 charge adjustment (a reversal of a charge),
+-- 3 payment adjustment (a reversal of a payment).
+CREATE OR REPLACE FUNCTION rpt_activity_type(p_Amount numeric, p_ReversalID integer) RETURNS integer
+LANGUAGE sql IMMUTABLE AS $$
+  SELECT CASE WHEN coalesce(p_ReversalID, 0) > 0 THEN CASE WHEN p_Amount < 0 THEN 2 ELSE 3 END
+              WHEN p_Amount < 0 THEN 1 ELSE 0 END
+$$;
+
+-- The transactions of a client's accounts on one transaction account (0: all) and cost center (0: all) in a period, each with its kind.
+CREATE OR REPLACE FUNCTION rpt_activity_detail(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp, p_TAcctID integer, p_CostCenterID integer)
+RETURNS TABLE (ARTransactionID integer, UnitAccountID integer, TAcctID integer, PostingDate timestamp, Description varchar, Type integer, Amount numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT t.ARTransactionID, t.UnitAccountID, t.TAcctID, t.PostingDate, coalesce(nullif(t.Description, ''), pc.LineItemDescription)::varchar,
+         rpt_activity_type(t.Amount, t.ReversalID), t.Amount
+  FROM ARTransactions t JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID LEFT JOIN PostingCodes pc ON pc.PostingCodeID = t.PostingCodeID
+  WHERE ua.ClientID = $1 AND NOT t.IsDeleted AND t.PostingDate BETWEEN $2 AND $3
+    AND (coalesce($4, 0) = 0 OR t.TAcctID = $4) AND (coalesce($5, 0) = 0 OR t.CostCenterID = $5)
+$$;
+
+-- Each account of the client: its balance before the period, the period's charges, payments and adjustments (payments and
+-- adjustments as positive amounts) and its balance at the end.
+CREATE OR REPLACE FUNCTION rpt_activity_summary(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp, p_TAcctID integer, p_CostCenterID integer)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, DisplayName varchar, IsCurrent boolean, TAcctID integer, SystemTAcctID varchar,
+  PriorBalance numeric, Charges numeric, Payments numeric, ChargeAdjustments numeric, PaymentAdjustments numeric, Adj numeric, Balance numeric)
+LANGUAGE sql STABLE AS $$
+  WITH prior AS (
+    SELECT t.UnitAccountID, sum(t.Amount) AS Amt FROM ARTransactions t JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID
+    WHERE ua.ClientID = $1 AND NOT t.IsDeleted AND t.PostingDate < $2
+      AND (coalesce($4, 0) = 0 OR t.TAcctID = $4) AND (coalesce($5, 0) = 0 OR t.CostCenterID = $5) GROUP BY t.UnitAccountID),
+  act AS (
+    SELECT d.UnitAccountID, sum(d.Amount) FILTER (WHERE d.Type = 0) AS Ch, -sum(d.Amount) FILTER (WHERE d.Type = 1) AS Pm,
+           -sum(d.Amount) FILTER (WHERE d.Type = 2) AS ChA, sum(d.Amount) FILTER (WHERE d.Type = 3) AS PmA
+    FROM rpt_activity_detail($1, $2, $3, $4, $5) d GROUP BY d.UnitAccountID)
+  SELECT r.UnitAccountID, r.AccountNumber::varchar, r.DisplayName::varchar, r.IsCurrent, coalesce($4, 0),
+         (SELECT ta.SystemTAcctID FROM TransactionAccounts ta WHERE ta.TAcctID = $4)::varchar,
+         coalesce(p.Amt, 0)::numeric(19,4), coalesce(a.Ch, 0)::numeric(19,4), coalesce(a.Pm, 0)::numeric(19,4),
+         coalesce(a.ChA, 0)::numeric(19,4), coalesce(a.PmA, 0)::numeric(19,4), (coalesce(a.PmA, 0) - coalesce(a.ChA, 0))::numeric(19,4),
+         (coalesce(p.Amt, 0) + coalesce(a.Ch, 0) - coalesce(a.Pm, 0) - coalesce(a.ChA, 0) + coalesce(a.PmA, 0))::numeric(19,4)
+  FROM rpt_homeowner_rows r LEFT JOIN prior p ON p.UnitAccountID = r.UnitAccountID LEFT JOIN act a ON a.UnitAccountID = r.UnitAccountID
+  WHERE r.ClientID = $1 ORDER BY r.AccountNumber
+$$;
+
+-- HomeOwnerActivityReport: "GetHomeownerActivityReportData" (ClientID, StartDate, EndDate, TAcctID).
+CREATE OR REPLACE FUNCTION GetHomeownerActivityReportData(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp, p_TAcctID integer)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, DisplayName varchar, IsCurrent boolean, TAcctID integer, SystemTAcctID varchar,
+  PriorBalance numeric, Charges numeric, Payments numeric, ChargeAdjustments numeric, PaymentAdjustments numeric, Adj numeric, Balance numeric)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_activity_summary($1, $2, $3, $4, 0) $$;
+
+-- HomeownerActivityReportDetail: "GetHomeownerActivityReportDataDetailSumm" (the same) -> the accounts' summary.
+CREATE OR REPLACE FUNCTION GetHomeownerActivityReportDataDetailSumm(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp, p_TAcctID integer)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, DisplayName varchar, IsCurrent boolean, TAcctID integer, SystemTAcctID varchar,
+  PriorBalance numeric, Charges numeric, Payments numeric, ChargeAdjustments numeric, PaymentAdjustments numeric, Adj numeric, Balance numeric)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_activity_summary($1, $2, $3, $4, 0) $$;
+
+-- HomeownerActivityReportDetail: "GetHomeownerActivityReportDataDetail" (the same) -> the period's transactions with their kind.
+CREATE OR REPLACE FUNCTION GetHomeownerActivityReportDataDetail(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp, p_TAcctID integer)
+RETURNS TABLE (ARTransactionID integer, UnitAccountID integer, TAcctID integer, PostingDate timestamp, Description varchar, Type integer, Amount numeric)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_activity_detail($1, $2, $3, $4, 0) ORDER BY 2, 4 $$;
+
+-- The cost center forms: the same with a cost center (ClientID, StartDate, EndDate, TAcctID, CostCenterID).
+CREATE OR REPLACE FUNCTION RPT_GetHomeownerActivityReportDataCC(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp, p_TAcctID integer, p_CostCenterID integer)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, DisplayName varchar, IsCurrent boolean, TAcctID integer, SystemTAcctID varchar,
+  PriorBalance numeric, Charges numeric, Payments numeric, ChargeAdjustments numeric, PaymentAdjustments numeric, Adj numeric, Balance numeric)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_activity_summary($1, $2, $3, $4, $5) $$;
+
+CREATE OR REPLACE FUNCTION RPT_GetHomeownerActivityReportDataDetailSummCC(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp, p_TAcctID integer, p_CostCenterID integer)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, DisplayName varchar, IsCurrent boolean, TAcctID integer, SystemTAcctID varchar,
+  PriorBalance numeric, Charges numeric, Payments numeric, ChargeAdjustments numeric, PaymentAdjustments numeric, Adj numeric, Balance numeric)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_activity_summary($1, $2, $3, $4, $5) $$;
+
+CREATE OR REPLACE FUNCTION RPT_GetHomeownerActivityReportDataDetailCC(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp, p_TAcctID integer, p_CostCenterID integer)
+RETURNS TABLE (ARTransactionID integer, UnitAccountID integer, TAcctID integer, PostingDate timestamp, Description varchar, Type integer, Amount numeric)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_activity_detail($1, $2, $3, $4, $5) ORDER BY 2, 4 $$;
