@@ -1044,3 +1044,51 @@ LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_activity_summary($1, $2, $3, $4, $5)
 CREATE OR REPLACE FUNCTION RPT_GetHomeownerActivityReportDataDetailCC(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp, p_TAcctID integer, p_CostCenterID integer)
 RETURNS TABLE (ARTransactionID integer, UnitAccountID integer, TAcctID integer, PostingDate timestamp, Description varchar, Type integer, Amount numeric)
 LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_activity_detail($1, $2, $3, $4, $5) ORDER BY 2, 4 $$;
+
+-- ===== Prepaid accounts (PrePaidReport, PrePaidReportbyCC, PrepaidByTAcct, PrepaidAndAR) =====
+-- An account is prepaid when its balance at the date is a credit (below zero); Balance is that (negative) balance.
+-- Current and/or prior owners' accounts as asked (1/0).
+
+-- The credit balances of a client's accounts at a date, per transaction account (0: all) and, when split, per cost center.
+CREATE OR REPLACE FUNCTION rpt_prepaid(p_ClientID integer, p_IncludeCurrent integer, p_IncludePrior integer, p_AsOf timestamp,
+  p_TAcctID integer, p_ByCostCenter boolean, p_Refunds boolean)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, DisplayName varchar, LotNumber integer, UnitNumber varchar, Address1 varchar,
+  PriorOwner boolean, CostCenterID integer, CostCenterName varchar, CostCenterNumber varchar, Balance numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT r.UnitAccountID, r.AccountNumber::varchar, r.DisplayName::varchar, r.LotNumber, r.UnitNumber::varchar, r.Address1::varchar,
+         NOT r.IsCurrent, CASE WHEN $6 THEN coalesce(t.CostCenterID, 0) ELSE 0 END,
+         max(cc.CostCenterName)::varchar, max(cc.CostCenterNumber)::varchar, sum(t.Amount)::numeric(19,4)
+  FROM rpt_homeowner_rows r JOIN ARTransactions t ON t.UnitAccountID = r.UnitAccountID AND NOT t.IsDeleted AND t.PostingDate <= $4
+    LEFT JOIN CostCenters cc ON $6 AND cc.CostCenterID = t.CostCenterID
+  WHERE r.ClientID = $1 AND ((r.IsCurrent AND coalesce($2, 0) <> 0) OR (NOT r.IsCurrent AND coalesce($3, 0) <> 0))
+    AND (coalesce($5, 0) = 0 OR t.TAcctID = $5) AND (NOT $7 OR coalesce(t.Refund, false))
+  GROUP BY r.UnitAccountID, r.AccountNumber, r.DisplayName, r.LotNumber, r.UnitNumber, r.Address1, r.IsCurrent,
+           CASE WHEN $6 THEN coalesce(t.CostCenterID, 0) ELSE 0 END
+  HAVING $7 OR sum(t.Amount) < 0
+  ORDER BY r.AccountNumber
+$$;
+
+-- "EXEC [GetPrepaidAccountBalances] <ClientID>, <IncludeCurrent>, <IncludePrior>, <AsOf>".
+CREATE OR REPLACE FUNCTION GetPrepaidAccountBalances(p_ClientID integer, p_IncludeCurrent integer, p_IncludePrior integer, p_AsOf timestamp)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, DisplayName varchar, LotNumber integer, UnitNumber varchar, Address1 varchar,
+  PriorOwner boolean, CostCenterID integer, CostCenterName varchar, CostCenterNumber varchar, Balance numeric)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_prepaid($1, $2, $3, $4, 0, false, false) $$;
+
+-- "EXEC [GetPrepaidAccountBalancesByTAcct] <ClientID>, <IncludeCurrent>, <IncludePrior>, <AsOf>, <TAcctID>".
+CREATE OR REPLACE FUNCTION GetPrepaidAccountBalancesByTAcct(p_ClientID integer, p_IncludeCurrent integer, p_IncludePrior integer, p_AsOf timestamp, p_TAcctID integer)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, DisplayName varchar, LotNumber integer, UnitNumber varchar, Address1 varchar,
+  PriorOwner boolean, CostCenterID integer, CostCenterName varchar, CostCenterNumber varchar, Balance numeric)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_prepaid($1, $2, $3, $4, $5, false, false) $$;
+
+-- "EXEC [GetPrepaidAccountBalancesCC] <ClientID>, <IncludeCurrent>, <IncludePrior>, <AsOf>" -> per cost center.
+CREATE OR REPLACE FUNCTION GetPrepaidAccountBalancesCC(p_ClientID integer, p_IncludeCurrent integer, p_IncludePrior integer, p_AsOf timestamp)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, DisplayName varchar, LotNumber integer, UnitNumber varchar, Address1 varchar,
+  PriorOwner boolean, CostCenterID integer, CostCenterName varchar, CostCenterNumber varchar, Balance numeric)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_prepaid($1, $2, $3, $4, 0, true, false) $$;
+
+-- "EXEC [GetPrepaidRefundBalance] <ClientID>, <IncludeCurrent>, <IncludePrior>, <AsOf>" -> the refunds posted to the accounts,
+-- per cost center.
+CREATE OR REPLACE FUNCTION GetPrepaidRefundBalance(p_ClientID integer, p_IncludeCurrent integer, p_IncludePrior integer, p_AsOf timestamp)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, DisplayName varchar, LotNumber integer, UnitNumber varchar, Address1 varchar,
+  PriorOwner boolean, CostCenterID integer, CostCenterName varchar, CostCenterNumber varchar, Balance numeric)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_prepaid($1, $2, $3, $4, 0, true, true) $$;
