@@ -1092,3 +1092,119 @@ CREATE OR REPLACE FUNCTION GetPrepaidRefundBalance(p_ClientID integer, p_Include
 RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, DisplayName varchar, LotNumber integer, UnitNumber varchar, Address1 varchar,
   PriorOwner boolean, CostCenterID integer, CostCenterName varchar, CostCenterNumber varchar, Balance numeric)
 LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_prepaid($1, $2, $3, $4, 0, true, true) $$;
+
+-- ===== Rent rolls (RentRollReportCC, RentRollDetailed, RentRollDetailedCC, PyramidCustomReportDataGenerator) and lease expirations =====
+
+-- Each home of the client (of one cost center's groups, 0: all) with its current account and tenant, its balance, security deposit
+-- balance and the month's charges, payments and adjustments (DateFrom .. AsOf), with the client's totals and vacant shares.
+CREATE OR REPLACE FUNCTION rpt_rentroll(p_ClientID integer, p_AsOfDate timestamp, p_DateFrom timestamp, p_CostCenterID integer)
+RETURNS TABLE (UnitID integer, UnitNumber varchar, Address1 varchar, UnitAccountID integer, AccountNumber varchar, DisplayName varchar,
+  IsCurrent boolean, StartDate timestamp, EndDate timestamp, BillableSQFT integer, BillingValue numeric, Ownership float8,
+  CurrentBalance numeric, SecDepBalance numeric, MTDCharge numeric, MTDPayment numeric, MTDAdjustment numeric, RecAmount numeric,
+  Amount numeric, BillingRecordID integer, CalcType integer, TotalSQFT integer, TotalUnitCount integer, TotalOwnership float8,
+  VacantSQFT integer, VacantUnitCount integer, VacantOwnership float8)
+LANGUAGE sql STABLE AS $$
+  WITH h AS (
+    SELECT u.UnitID, u.UnitNumber, u.Address1, u.BillableSQFT, u.BillingValue, u.PercentOwnership, coalesce(u.Vacant, false) AS Vacant,
+           r.UnitAccountID, r.AccountNumber, r.DisplayName, r.IsCurrent, r.StartDate, r.EndDate
+    FROM Units u LEFT JOIN Groups g ON g.GroupID = u.GroupID
+      LEFT JOIN rpt_homeowner_rows r ON r.UnitID = u.UnitID AND r.IsCurrent
+    WHERE u.ClientID = $1 AND NOT u.IsDeleted AND (coalesce($4, 0) = 0 OR g.CostCenterID = $4))
+  SELECT h.UnitID, h.UnitNumber::varchar, h.Address1::varchar, h.UnitAccountID, h.AccountNumber::varchar, h.DisplayName::varchar,
+         h.IsCurrent, h.StartDate, h.EndDate, h.BillableSQFT, h.BillingValue, h.PercentOwnership,
+         coalesce(ua_balance(h.UnitAccountID, $2 + interval '1 day'), 0),
+         coalesce((SELECT sum(t.Amount) FROM ARTransactions t JOIN TransactionAccounts ta ON ta.TAcctID = t.TAcctID AND coalesce(ta.SecDeposit, false)
+                   WHERE t.UnitAccountID = h.UnitAccountID AND NOT t.IsDeleted AND t.PostingDate < $2 + interval '1 day'), 0)::numeric(19,4),
+         coalesce((SELECT sum(d.Amount) FROM ARTransactions d WHERE d.UnitAccountID = h.UnitAccountID AND NOT d.IsDeleted
+                   AND d.PostingDate >= $3 AND d.PostingDate < $2 + interval '1 day' AND rpt_activity_type(d.Amount, d.ReversalID) = 0), 0)::numeric(19,4),
+         coalesce((SELECT -sum(d.Amount) FROM ARTransactions d WHERE d.UnitAccountID = h.UnitAccountID AND NOT d.IsDeleted
+                   AND d.PostingDate >= $3 AND d.PostingDate < $2 + interval '1 day' AND rpt_activity_type(d.Amount, d.ReversalID) = 1), 0)::numeric(19,4),
+         coalesce((SELECT sum(d.Amount) FROM ARTransactions d WHERE d.UnitAccountID = h.UnitAccountID AND NOT d.IsDeleted
+                   AND d.PostingDate >= $3 AND d.PostingDate < $2 + interval '1 day' AND rpt_activity_type(d.Amount, d.ReversalID) > 1), 0)::numeric(19,4),
+         0::numeric(19,4), br.Amount, br.BillingRecordID, br.CalcType,
+         (SELECT sum(x.BillableSQFT)::integer FROM h x), (SELECT count(*)::integer FROM h x),
+         (SELECT sum(x.PercentOwnership) FROM h x),
+         (SELECT coalesce(sum(x.BillableSQFT), 0)::integer FROM h x WHERE x.Vacant),
+         (SELECT count(*)::integer FROM h x WHERE x.Vacant), (SELECT coalesce(sum(x.PercentOwnership), 0) FROM h x WHERE x.Vacant)
+  FROM h LEFT JOIN LATERAL (SELECT b.* FROM BillingRecordItems i JOIN BillingRecords b ON b.BillingRecordID = i.BillingRecordID AND NOT b.IsDeleted
+                            WHERE i.UnitID = h.UnitID ORDER BY b.BillingRecordID LIMIT 1) br ON true
+  ORDER BY h.UnitNumber, h.Address1
+$$;
+
+-- The client's billing records with the homes they bill (ItemID: the home).
+CREATE OR REPLACE FUNCTION rpt_rentroll_details(p_ClientID integer)
+RETURNS TABLE (BillingRecordID integer, ItemID integer, BRName varchar, CalcType integer, Amount numeric, StartDate timestamp, EndDate timestamp,
+  Frequency integer)
+LANGUAGE sql STABLE AS $$
+  SELECT b.BillingRecordID, i.UnitID, b.Name::varchar, b.CalcType, b.Amount, b.StartDate, b.EndDate, b.Frequency
+  FROM BillingRecords b JOIN BillingRecordItems i ON i.BillingRecordID = b.BillingRecordID
+  WHERE b.ClientID = $1 AND NOT b.IsDeleted ORDER BY b.BillingRecordID, i.UnitID
+$$;
+
+-- RentRollReportCC (whole client): "LoadRentRollReportData" (ClientID, AsOfDate, DateFrom).
+
+-- RentRollReportCC (whole client): "LoadRentRollReportData" (ClientID, AsOfDate, DateFrom).
+CREATE OR REPLACE FUNCTION LoadRentRollReportData(p_ClientID integer, p_AsOfDate timestamp, p_DateFrom timestamp)
+RETURNS TABLE (UnitID integer, UnitNumber varchar, Address1 varchar, UnitAccountID integer, AccountNumber varchar, DisplayName varchar,
+  IsCurrent boolean, StartDate timestamp, EndDate timestamp, BillableSQFT integer, BillingValue numeric, Ownership float8,
+  CurrentBalance numeric, SecDepBalance numeric, MTDCharge numeric, MTDPayment numeric, MTDAdjustment numeric, RecAmount numeric,
+  Amount numeric, BillingRecordID integer, CalcType integer, TotalSQFT integer, TotalUnitCount integer, TotalOwnership float8,
+  VacantSQFT integer, VacantUnitCount integer, VacantOwnership float8)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_rentroll($1, $2, $3, 0) $$;
+
+-- RentRollReportCC: "EXEC [LoadRentRollReportDataForCC] <ClientID>, <AsOfDate>, <DateFrom>, <CostCenterID>".
+CREATE OR REPLACE FUNCTION LoadRentRollReportDataForCC(p_ClientID integer, p_AsOfDate timestamp, p_DateFrom timestamp, p_CostCenterID integer)
+RETURNS TABLE (UnitID integer, UnitNumber varchar, Address1 varchar, UnitAccountID integer, AccountNumber varchar, DisplayName varchar,
+  IsCurrent boolean, StartDate timestamp, EndDate timestamp, BillableSQFT integer, BillingValue numeric, Ownership float8,
+  CurrentBalance numeric, SecDepBalance numeric, MTDCharge numeric, MTDPayment numeric, MTDAdjustment numeric, RecAmount numeric,
+  Amount numeric, BillingRecordID integer, CalcType integer, TotalSQFT integer, TotalUnitCount integer, TotalOwnership float8,
+  VacantSQFT integer, VacantUnitCount integer, VacantOwnership float8)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_rentroll($1, $2, $3, $4) $$;
+
+-- RentRollDetailed: "EXEC [LoadRentRollDetailReportData] <ClientID>, <AsOfDate>, <DateFrom>".
+CREATE OR REPLACE FUNCTION LoadRentRollDetailReportData(p_ClientID integer, p_AsOfDate timestamp, p_DateFrom timestamp)
+RETURNS TABLE (UnitID integer, UnitNumber varchar, Address1 varchar, UnitAccountID integer, AccountNumber varchar, DisplayName varchar,
+  IsCurrent boolean, StartDate timestamp, EndDate timestamp, BillableSQFT integer, BillingValue numeric, Ownership float8,
+  CurrentBalance numeric, SecDepBalance numeric, MTDCharge numeric, MTDPayment numeric, MTDAdjustment numeric, RecAmount numeric,
+  Amount numeric, BillingRecordID integer, CalcType integer, TotalSQFT integer, TotalUnitCount integer, TotalOwnership float8,
+  VacantSQFT integer, VacantUnitCount integer, VacantOwnership float8)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_rentroll($1, $2, $3, 0) $$;
+
+-- RentRollDetailedCC: "EXEC [LoadRentRollDetailReportDataForCC] <ClientID>, <AsOfDate>, <DateFrom>, <CostCenterID>".
+CREATE OR REPLACE FUNCTION LoadRentRollDetailReportDataForCC(p_ClientID integer, p_AsOfDate timestamp, p_DateFrom timestamp, p_CostCenterID integer)
+RETURNS TABLE (UnitID integer, UnitNumber varchar, Address1 varchar, UnitAccountID integer, AccountNumber varchar, DisplayName varchar,
+  IsCurrent boolean, StartDate timestamp, EndDate timestamp, BillableSQFT integer, BillingValue numeric, Ownership float8,
+  CurrentBalance numeric, SecDepBalance numeric, MTDCharge numeric, MTDPayment numeric, MTDAdjustment numeric, RecAmount numeric,
+  Amount numeric, BillingRecordID integer, CalcType integer, TotalSQFT integer, TotalUnitCount integer, TotalOwnership float8,
+  VacantSQFT integer, VacantUnitCount integer, VacantOwnership float8)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_rentroll($1, $2, $3, $4) $$;
+
+-- PyramidCustomReportDataGenerator: "EXEC [PyramidLoadRentRollReportData] <ClientID>, <AsOfDate>, <AsOfMonth>".
+CREATE OR REPLACE FUNCTION PyramidLoadRentRollReportData(p_ClientID integer, p_AsOfDate timestamp, p_AsOfMonth timestamp)
+RETURNS TABLE (UnitID integer, UnitNumber varchar, Address1 varchar, UnitAccountID integer, AccountNumber varchar, DisplayName varchar,
+  IsCurrent boolean, StartDate timestamp, EndDate timestamp, BillableSQFT integer, BillingValue numeric, Ownership float8,
+  CurrentBalance numeric, SecDepBalance numeric, MTDCharge numeric, MTDPayment numeric, MTDAdjustment numeric, RecAmount numeric,
+  Amount numeric, BillingRecordID integer, CalcType integer, TotalSQFT integer, TotalUnitCount integer, TotalOwnership float8,
+  VacantSQFT integer, VacantUnitCount integer, VacantOwnership float8)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_rentroll($1, $2, $3, 0) $$;
+
+-- PyramidCustomReportDataGenerator: "EXEC [PyramidLoadRentRollDetailReportData] <ClientID>, <AsOfDate>, <AsOfMonth>".
+CREATE OR REPLACE FUNCTION PyramidLoadRentRollDetailReportData(p_ClientID integer, p_AsOfDate timestamp, p_AsOfMonth timestamp)
+RETURNS TABLE (UnitID integer, UnitNumber varchar, Address1 varchar, UnitAccountID integer, AccountNumber varchar, DisplayName varchar,
+  IsCurrent boolean, StartDate timestamp, EndDate timestamp, BillableSQFT integer, BillingValue numeric, Ownership float8,
+  CurrentBalance numeric, SecDepBalance numeric, MTDCharge numeric, MTDPayment numeric, MTDAdjustment numeric, RecAmount numeric,
+  Amount numeric, BillingRecordID integer, CalcType integer, TotalSQFT integer, TotalUnitCount integer, TotalOwnership float8,
+  VacantSQFT integer, VacantUnitCount integer, VacantOwnership float8)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_rentroll($1, $2, $3, 0) $$;
+
+-- RentRollDetailed, RentRollDetailedCC: "EXEC [GetRentRollReportDetails] <ClientID>" -> the billing records and their homes.
+CREATE OR REPLACE FUNCTION GetRentRollReportDetails(p_ClientID integer)
+RETURNS TABLE (BillingRecordID integer, ItemID integer, BRName varchar, CalcType integer, Amount numeric, StartDate timestamp, EndDate timestamp,
+  Frequency integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_rentroll_details($1) $$;
+
+-- PyramidCustomReportDataGenerator: "EXEC [PyramidGetRentRollReportDetails] <ClientID>".
+CREATE OR REPLACE FUNCTION PyramidGetRentRollReportDetails(p_ClientID integer)
+RETURNS TABLE (BillingRecordID integer, ItemID integer, BRName varchar, CalcType integer, Amount numeric, StartDate timestamp, EndDate timestamp,
+  Frequency integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_rentroll_details($1) $$;
