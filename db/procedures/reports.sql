@@ -1208,3 +1208,63 @@ CREATE OR REPLACE FUNCTION PyramidGetRentRollReportDetails(p_ClientID integer)
 RETURNS TABLE (BillingRecordID integer, ItemID integer, BRName varchar, CalcType integer, Amount numeric, StartDate timestamp, EndDate timestamp,
   Frequency integer)
 LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_rentroll_details($1) $$;
+
+-- LeaseExpirationReport: "EXEC [LoadLeaseExpirationReportData] <ClientID>, <AsOf>, <NumDays>" -> the renters whose lease ends within
+-- the days after the date, with their home and its billing.
+CREATE OR REPLACE FUNCTION LoadLeaseExpirationReportData(p_ClientID integer, p_AsOf timestamp, p_NumDays integer)
+RETURNS TABLE (UnitID integer, UnitNumber varchar, Address1 varchar, AccountNumber varchar, DisplayName varchar, RentalStartDate timestamp,
+  RentalEndDate timestamp, BillableSQFT integer, BillingValue numeric, Ownership float8, BillingRecordID integer, CalcType integer,
+  Amount numeric, Frequency integer, CostCenter varchar, GroupCCID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT u.UnitID, u.UnitNumber::varchar, u.Address1::varchar, ua.AccountNumber::varchar, c.DisplayName::varchar, l.RentalStartDate, l.RentalEndDate,
+         u.BillableSQFT, u.BillingValue, u.PercentOwnership, br.BillingRecordID, br.CalcType, br.Amount, br.Frequency,
+         (SELECT cc.CostCenterName FROM CostCenters cc WHERE cc.CostCenterID = g.CostCenterID)::varchar, g.CostCenterID
+  FROM LinkContactToUnitAccount l JOIN Contacts c ON c.ContactID = l.ContactID AND NOT c.IsDeleted
+    JOIN UnitAccounts ua ON ua.UnitAccountID = l.UnitAccountID AND NOT ua.IsDeleted AND ua.IsCurrent
+    JOIN Units u ON u.UnitID = ua.UnitID LEFT JOIN Groups g ON g.GroupID = u.GroupID
+    LEFT JOIN LATERAL (SELECT b.* FROM BillingRecordItems i JOIN BillingRecords b ON b.BillingRecordID = i.BillingRecordID AND NOT b.IsDeleted
+                       WHERE i.UnitID = u.UnitID ORDER BY b.BillingRecordID LIMIT 1) br ON true
+  WHERE ua.ClientID = $1 AND l.IsRenter AND NOT l.IsDeleted AND l.RentalEndDate BETWEEN $2 AND $2 + make_interval(days => coalesce($3, 0))
+  ORDER BY l.RentalEndDate, u.UnitNumber
+$$;
+
+-- LeaseExpirationReport (a rental client): "EXEC [LoadLeaseExpirationRentalReportData] <ClientID>, <AsOf>, <NumDays>" -> the tenant
+-- accounts whose term ends within the days after the date.
+CREATE OR REPLACE FUNCTION LoadLeaseExpirationRentalReportData(p_ClientID integer, p_AsOf timestamp, p_NumDays integer)
+RETURNS TABLE (UnitID integer, UnitNumber varchar, Address1 varchar, AccountNumber varchar, DisplayName varchar, RentalStartDate timestamp,
+  RentalEndDate timestamp, BillableSQFT integer, BillingValue numeric, Ownership float8, BillingRecordID integer, CalcType integer,
+  Amount numeric, Frequency integer, CostCenter varchar, GroupCCID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT u.UnitID, u.UnitNumber::varchar, u.Address1::varchar, r.AccountNumber::varchar, r.DisplayName::varchar, r.StartDate, r.EndDate,
+         u.BillableSQFT, u.BillingValue, u.PercentOwnership, br.BillingRecordID, br.CalcType, br.Amount, br.Frequency,
+         (SELECT cc.CostCenterName FROM CostCenters cc WHERE cc.CostCenterID = g.CostCenterID)::varchar, g.CostCenterID
+  FROM rpt_homeowner_rows r JOIN Units u ON u.UnitID = r.UnitID LEFT JOIN Groups g ON g.GroupID = u.GroupID
+    LEFT JOIN LATERAL (SELECT b.* FROM BillingRecordItems i JOIN BillingRecords b ON b.BillingRecordID = i.BillingRecordID AND NOT b.IsDeleted
+                       WHERE i.UnitID = u.UnitID ORDER BY b.BillingRecordID LIMIT 1) br ON true
+  WHERE r.ClientID = $1 AND r.IsCurrent AND r.EndDate BETWEEN $2 AND $2 + make_interval(days => coalesce($3, 0))
+  ORDER BY r.EndDate, u.UnitNumber
+$$;
+
+-- LeaseProfile: "EXEC [LeaseProfileReportData] <UnitAccountID>, <ContactID>" -> one row per billing record of the account's home, with
+-- the home, the tenant (the contact) with mailing address and lease dates, and the management company's name.
+CREATE OR REPLACE FUNCTION LeaseProfileReportData(p_UnitAccountID integer, p_ContactID integer)
+RETURNS TABLE (UnitID integer, ManagementCompanyName varchar, Address1 varchar, Address2 varchar, UnitNumber varchar, AccountNumber varchar,
+  DisplayName varchar, MailingAddress1 varchar, MailingAddress2 varchar, MailingCity varchar, MailingState varchar, MailingZipCode varchar,
+  RentalStartDate timestamp, RentalEndDate timestamp, BillableSQFT integer, BillingValue numeric, PercentOwnership float8,
+  BillingRecordID integer, Name varchar, Description varchar, CalcType integer, Amount numeric, Frequency integer, StartDate timestamp, EndDate timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT u.UnitID, (SELECT m.Name FROM MgmtCoSettings m ORDER BY 1 LIMIT 1)::varchar, u.Address1::varchar, u.Address2::varchar, u.UnitNumber::varchar,
+         ua.AccountNumber::varchar, c.DisplayName::varchar,
+         CASE WHEN coalesce(c.SameAsUnit, true) THEN u.Address1 ELSE c.Address1 END::varchar,
+         CASE WHEN coalesce(c.SameAsUnit, true) THEN u.Address2 ELSE c.Address2 END::varchar,
+         CASE WHEN coalesce(c.SameAsUnit, true) THEN u.City ELSE c.City END::varchar,
+         CASE WHEN coalesce(c.SameAsUnit, true) THEN u.State ELSE c.State END::varchar,
+         CASE WHEN coalesce(c.SameAsUnit, true) THEN u.ZipCode ELSE c.ZipCode END::varchar,
+         coalesce(l.RentalStartDate, ua.StartDate), coalesce(l.RentalEndDate, ua.EndDate), u.BillableSQFT, u.BillingValue, u.PercentOwnership,
+         b.BillingRecordID, b.Name::varchar, b.Description::varchar, b.CalcType, b.Amount, b.Frequency, b.StartDate, b.EndDate
+  FROM UnitAccounts ua JOIN Units u ON u.UnitID = ua.UnitID
+    JOIN BillingRecordItems i ON i.UnitID = u.UnitID JOIN BillingRecords b ON b.BillingRecordID = i.BillingRecordID AND NOT b.IsDeleted
+    LEFT JOIN Contacts c ON c.ContactID = $2
+    LEFT JOIN LinkContactToUnitAccount l ON l.UnitAccountID = ua.UnitAccountID AND l.ContactID = $2 AND NOT l.IsDeleted
+  WHERE ua.UnitAccountID = $1 ORDER BY b.StartDate, b.BillingRecordID
+$$;
