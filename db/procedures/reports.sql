@@ -1268,3 +1268,107 @@ LANGUAGE sql STABLE AS $$
     LEFT JOIN LinkContactToUnitAccount l ON l.UnitAccountID = ua.UnitAccountID AND l.ContactID = $2 AND NOT l.IsDeleted
   WHERE ua.UnitAccountID = $1 ORDER BY b.StartDate, b.BillingRecordID
 $$;
+
+-- ===== Letters, escrow documents, exceptions and billing checks =====
+
+-- LettersReport: "EXEC GetLettersForClientAndDateRange <ClientID>, <StartDate>, <EndDate>" -> the documents printed in the period for
+-- the client's accounts (RefType 13) and homes (RefType 3), with their template, recipient and home.
+CREATE OR REPLACE FUNCTION GetLettersForClientAndDateRange(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp)
+RETURNS TABLE (ClientID integer, ClientName varchar, LetterDate timestamp, Letter varchar, LetterType varchar, Recipient varchar, Owner varchar,
+  AccountNumber varchar, LotNumber integer, UnitNumber varchar, Address1 varchar, Address2 varchar, AdditionalInfo varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT r.ClientID, r.ClientName::varchar, coalesce(d.DatePrinted, d.DateCreated), t.Name::varchar,
+         (CASE WHEN coalesce(d.IsReprint, false) THEN 'Reprint' ELSE 'Letter' END)::varchar,
+         coalesce((SELECT c.DisplayName FROM Contacts c WHERE c.ContactID = d.RecipientID), r.DisplayName)::varchar, r.DisplayName::varchar,
+         r.AccountNumber::varchar, r.LotNumber, r.UnitNumber::varchar, r.Address1::varchar, r.Address2::varchar,
+         (CASE WHEN coalesce(d.IsPDF, false) THEN 'PDF' END)::varchar
+  FROM PrintedDocuments d JOIN rpt_homeowner_rows r ON (d.RefType = 13 AND r.UnitAccountID = d.RefID) OR (d.RefType = 3 AND r.UnitID = d.RefID AND r.IsCurrent)
+    LEFT JOIN Templates t ON t.TemplateID = d.TemplateID
+  WHERE r.ClientID = $1 AND NOT coalesce(d.IsDeleted, false) AND coalesce(d.DatePrinted, d.DateCreated) BETWEEN $2 AND $3
+  ORDER BY 3, r.LotNumber, r.UnitNumber
+$$;
+
+-- EscrowDocsReport: "EXEC GetEDReportData <StartDate>, <EndDate>, '<ClientIDs, comma separated>'" -> the escrow documents sent in the
+-- period for those clients' accounts.
+CREATE OR REPLACE FUNCTION GetEDReportData(p_StartDate timestamp, p_EndDate timestamp, p_ClientIDs varchar)
+RETURNS TABLE (ClientName varchar, TransactionDate timestamp, UnitAddress varchar, Owner varchar, Template varchar, DeliveryMethod varchar,
+  Email varchar, Preparer varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientName::varchar, e.DateCreated, coalesce(e.UnitAddress, trim(concat_ws(' ', r.UnitNumber, r.Address1)))::varchar, r.DisplayName::varchar,
+         t.Name::varchar, e.DeliveryMethod::varchar, e.Email::varchar, e.Preparer::varchar
+  FROM EscrowDocsTransactions e JOIN UnitAccounts ua ON ua.UnitAccountID = e.UnitAccountID JOIN Clients c ON c.ClientID = ua.ClientID
+    LEFT JOIN rpt_homeowner_rows r ON r.UnitAccountID = e.UnitAccountID LEFT JOIN Templates t ON t.TemplateID = e.TemplateID
+  WHERE e.DateCreated BETWEEN $1 AND $2
+    AND (coalesce($3, '') = '' OR ua.ClientID::text = ANY (string_to_array(replace($3, ' ', ''), ',')))
+  ORDER BY c.ClientName, e.DateCreated
+$$;
+
+-- ExceptionReport: "EXEC [RPT_ExceptionReport] <ClientID>, <AsOf>" -> the client's accounts held out of the processes at the date:
+-- ExceptionType 0 (delinquency) for a delinquency hold or a delinquency handled only by hand, 1 (billing) for an accounting hold.
+CREATE OR REPLACE FUNCTION RPT_ExceptionReport(p_ClientID integer, p_AsOf timestamp)
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, DisplayName varchar, LotNumber integer, UnitNumber varchar, Address1 varchar,
+  EndDate timestamp, LastPaymentDate timestamp, ExceptionType integer, Reason varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT r.UnitAccountID, r.AccountNumber::varchar, r.DisplayName::varchar, r.LotNumber, r.UnitNumber::varchar, r.Address1::varchar, r.EndDate,
+         r.LastPaymentDate, x.T, x.Reason::varchar
+  FROM rpt_homeowner_rows r JOIN UnitAccounts ua ON ua.UnitAccountID = r.UnitAccountID
+    JOIN LATERAL (SELECT 0 AS T, 'Delinquency hold' AS Reason WHERE coalesce(ua.Hold, false) OR coalesce(ua.OnHold, false)
+                  UNION ALL SELECT 0, coalesce(d.Description, 'Manual processing only') FROM Delinquencies d
+                    WHERE d.UnitAccountID = ua.UnitAccountID AND NOT d.IsDeleted AND coalesce(d.ManualProcessOnly, false)
+                      AND coalesce(d.Closed, 0) = 0 AND (d.DelinquencyDate IS NULL OR d.DelinquencyDate <= $2)
+                  UNION ALL SELECT 1, 'Accounting hold' WHERE coalesce(ua.AccountingHold, false)) x ON true
+  WHERE r.ClientID = $1 ORDER BY x.T, r.LotNumber, r.UnitNumber
+$$;
+
+-- BRExceptions: "EXEC [BillingRecordEligibilityReport] <ClientID>" -> each contact link of the client's accounts (the report checks
+-- which homes can't be billed: no current account, no primary contact, ...).
+CREATE OR REPLACE FUNCTION BillingRecordEligibilityReport(p_ClientID integer)
+RETURNS TABLE (UnitID integer, LotNumber integer, UnitNumber varchar, Address1 varchar, UnitAccountID integer, StartDate timestamp, EndDate timestamp,
+  IsCurrent boolean, ContactID integer, IsPrimary boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT u.UnitID, u.LotNumber, u.UnitNumber::varchar, u.Address1::varchar, ua.UnitAccountID, ua.StartDate, ua.EndDate, ua.IsCurrent,
+         l.ContactID, l.IsPrimary
+  FROM Units u LEFT JOIN UnitAccounts ua ON ua.UnitID = u.UnitID AND NOT ua.IsDeleted
+    LEFT JOIN LinkContactToUnitAccount l ON l.UnitAccountID = ua.UnitAccountID AND NOT l.IsDeleted
+  WHERE u.ClientID = $1 AND NOT u.IsDeleted ORDER BY u.LotNumber, u.UnitNumber, ua.StartDate, l.IsPrimary DESC
+$$;
+
+-- BRItemsReport: "EXEC [LoadBillingRecordItemsVerbose] <BillingRecordID>, 0" -> the homes the billing record bills.
+CREATE OR REPLACE FUNCTION LoadBillingRecordItemsVerbose(p_BillingRecordID integer, p_Option integer)
+RETURNS TABLE (BillingRecordID integer, UnitID integer, Processed boolean, LotNumber integer, UnitNumber varchar, Address1 varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT i.BillingRecordID, i.UnitID, i.Processed, u.LotNumber, u.UnitNumber::varchar, u.Address1::varchar
+  FROM BillingRecordItems i JOIN Units u ON u.UnitID = i.UnitID WHERE i.BillingRecordID = $1 ORDER BY u.LotNumber, u.UnitNumber
+$$;
+
+-- BillingRunVerification: "EXEC [REPORT_BillingRunReport] <ClientID>" -> two results, handed over as cursors: the client's billing
+-- records (0: all clients') with their last run and the run their frequency (0 month, 1 quarter, 2 half year, 3 year) called for, and
+-- the current accounts not charged since that run.
+CREATE OR REPLACE FUNCTION REPORT_BillingRunReport(p_ClientID integer)
+RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+BEGIN
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'report_billingrunreport_records') THEN EXECUTE 'CLOSE report_billingrunreport_records'; END IF;
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'report_billingrunreport_units') THEN EXECUTE 'CLOSE report_billingrunreport_units'; END IF;
+  EXECUTE 'DECLARE report_billingrunreport_records CURSOR WITH HOLD FOR
+    SELECT b.BillingRecordID, b.ClientID, c.ClientName, b.Name, b.StartDate, b.EndDate, b.Frequency, x.LastRun, x.ShouldHaveRunLast,
+           CASE WHEN x.LastRun IS NULL THEN ''Never Run'' WHEN x.LastRun < x.ShouldHaveRunLast THEN ''Behind'' ELSE ''OK'' END AS Status
+    FROM BillingRecords b JOIN Clients c ON c.ClientID = b.ClientID
+      CROSS JOIN LATERAL (SELECT (SELECT max(r.PostingDate) FROM BillingRuns r WHERE r.BillingRecordID = b.BillingRecordID) AS LastRun,
+        (date_trunc(''month'', LOCALTIMESTAMP) - make_interval(months => (date_part(''month'', LOCALTIMESTAMP)::integer - 1)
+           % CASE coalesce(b.Frequency, 0) WHEN 1 THEN 3 WHEN 2 THEN 6 WHEN 3 THEN 12 ELSE 1 END))::timestamp AS ShouldHaveRunLast) x
+    WHERE NOT b.IsDeleted AND (coalesce($1, 0) = 0 OR b.ClientID = $1) AND (b.EndDate IS NULL OR b.EndDate >= LOCALTIMESTAMP)
+    ORDER BY c.ClientName, b.Name' USING $1;
+  EXECUTE 'DECLARE report_billingrunreport_units CURSOR WITH HOLD FOR
+    SELECT r.ClientName, r.UnitAccountID, r.DisplayName, r.LotNumber, r.UnitNumber, r.Address1,
+           (SELECT max(t.PostingDate) FROM ARTransactions t WHERE t.UnitAccountID = r.UnitAccountID AND NOT t.IsDeleted AND t.Amount > 0) AS LastUnitBilling,
+           (SELECT max(t.PostingDate) FROM ARTransactions t JOIN UnitAccounts x ON x.UnitAccountID = t.UnitAccountID
+             WHERE x.ClientID = r.ClientID AND NOT t.IsDeleted AND t.Amount > 0) AS LastPostedCharge
+    FROM rpt_homeowner_rows r
+    WHERE r.IsCurrent AND (coalesce($1, 0) = 0 OR r.ClientID = $1)
+      AND coalesce((SELECT max(t.PostingDate) FROM ARTransactions t WHERE t.UnitAccountID = r.UnitAccountID AND NOT t.IsDeleted AND t.Amount > 0), ''1900-01-01'')
+        < coalesce((SELECT max(t.PostingDate) FROM ARTransactions t JOIN UnitAccounts x ON x.UnitAccountID = t.UnitAccountID
+             WHERE x.ClientID = r.ClientID AND NOT t.IsDeleted AND t.Amount > 0), ''1900-01-01'')
+    ORDER BY r.ClientName, r.LotNumber, r.UnitNumber' USING $1;
+  RETURN NEXT 'report_billingrunreport_records';
+  RETURN NEXT 'report_billingrunreport_units';
+END $$;
