@@ -1372,3 +1372,40 @@ BEGIN
   RETURN NEXT 'report_billingrunreport_records';
   RETURN NEXT 'report_billingrunreport_units';
 END $$;
+
+-- ===== The customer's custom report generators (089 AccountingReports, PELRAVEL, Pyramid) =====
+
+-- Resident and staff requests of a client in a period (Keys): A staff work orders, B staff violations, C resident work orders,
+-- D resident violations, E resident service requests (Source 0: entered by staff); each with its date, whether it was
+-- assigned, whether it is done and the hours it took.
+CREATE OR REPLACE FUNCTION rpt_keys_requests(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp)
+RETURNS TABLE (RowType varchar, ItemDate timestamp, Assigned boolean, Completed boolean, Hours numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT (CASE WHEN coalesce(m.Source, 0) = 0 THEN 'A' WHEN m.Status = 3 THEN 'E' ELSE 'C' END)::varchar, m.ProblemDate,
+         coalesce(m.VendorID, 0) > 0 OR coalesce(m.AssignedTo, 0) > 0, m.Status = 1, NULL::numeric
+  FROM MaintenanceProblems m WHERE m.ClientID = $1 AND NOT m.IsDeleted AND m.ProblemDate BETWEEN $2 AND $3
+  UNION ALL
+  SELECT (CASE WHEN coalesce(v.Source, 0) = 0 THEN 'B' ELSE 'D' END)::varchar, v.ViolationDate, coalesce(v.InspectorID, 0) > 0, v.Status = 1,
+         (extract(epoch FROM v.ClosedDate - v.ViolationDate) / 3600)::numeric
+  FROM Violations v WHERE v.ClientID = $1 AND NOT v.IsDeleted AND v.ViolationDate BETWEEN $2 AND $3
+$$;
+
+-- KeysCustomReportGenerator: "Custom_KeysReportData" (ClientID, InputStartDate, InputEndDate) -> one row a month of the period and
+-- request type: submitted, assigned, completed and the average hours to complete.
+CREATE OR REPLACE FUNCTION Custom_KeysReportData(p_ClientID integer, p_InputStartDate timestamp, p_InputEndDate timestamp)
+RETURNS TABLE (RowType varchar, StartDate timestamp, EndDate timestamp, Submitted integer, Assigned integer, Completed integer, AverageHours numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT r.RowType, date_trunc('month', r.ItemDate)::timestamp, (date_trunc('month', r.ItemDate) + interval '1 month' - interval '1 second')::timestamp,
+         count(*)::integer, count(*) FILTER (WHERE r.Assigned)::integer, count(*) FILTER (WHERE r.Completed)::integer,
+         coalesce(round(avg(r.Hours) FILTER (WHERE r.Completed), 2), 0)
+  FROM rpt_keys_requests($1, $2, $3) r GROUP BY 1, 2, 3 ORDER BY 2, 1
+$$;
+
+-- KeysCustomReportGenerator: "Custom_KeysReportDataYTD" (the same) -> one row a request type for the year before the period.
+CREATE OR REPLACE FUNCTION Custom_KeysReportDataYTD(p_ClientID integer, p_InputStartDate timestamp, p_InputEndDate timestamp)
+RETURNS TABLE (RowType varchar, Submitted integer, Assigned integer, Completed integer, AverageHours numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT r.RowType, count(*)::integer, count(*) FILTER (WHERE r.Assigned)::integer, count(*) FILTER (WHERE r.Completed)::integer,
+         coalesce(round(avg(r.Hours) FILTER (WHERE r.Completed), 2), 0)
+  FROM rpt_keys_requests($1, $2 - interval '1 year', $3 - interval '1 year') r GROUP BY 1 ORDER BY 1
+$$;
