@@ -1409,3 +1409,135 @@ LANGUAGE sql STABLE AS $$
          coalesce(round(avg(r.Hours) FILTER (WHERE r.Completed), 2), 0)
   FROM rpt_keys_requests($1, $2 - interval '1 year', $3 - interval '1 year') r GROUP BY 1 ORDER BY 1
 $$;
+
+-- The client's accounts as the custom report generators read them (the chart of accounts).
+CREATE OR REPLACE FUNCTION rpt_coa(p_ClientID integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer, AccountType varchar, ParentID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.AccountNumber::varchar, a.AccountName::varchar, a.AccountTypeID, t.AccountType::varchar, coalesce(a.ParentID, 0)
+  FROM Accounts a LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+  WHERE a.ClientID = $1 AND NOT coalesce(a.IsDeleted, false)
+$$;
+
+-- PELRAVELCustomReportDataGenerator: "EXEC GetReportCOA <ClientID>".
+CREATE OR REPLACE FUNCTION GetReportCOA(p_ClientID integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer, AccountType varchar, ParentID integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_coa($1) ORDER BY 2 $$;
+
+-- The budget of a client's accounts for months StartMonth..EndMonth of a budget (BudgetID 0: the client's approved budget of the
+-- year), per cost center when split: BudgetedAmount, and Balance the same amount.
+CREATE OR REPLACE FUNCTION rpt_budget(p_ClientID integer, p_Year integer, p_StartMonth integer, p_EndMonth integer, p_BudgetID integer, p_ByCostCenter boolean)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, CostCenterID integer,
+  Year integer, BudgetedAmount numeric, Balance numeric, Used boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.AccountNumber, a.AccountName, a.AccountType, a.ParentID, CASE WHEN $6 THEN coalesce(bl.CostCenterID, 0) ELSE 0 END,
+         max(b.Year), coalesce(sum(bi.Amount), 0)::numeric(19,4), coalesce(sum(bi.Amount), 0)::numeric(19,4), false
+  FROM Budgets b JOIN BudgetLines bl ON bl.BudgetID = b.BudgetID AND NOT coalesce(bl.IsDeleted, false)
+    JOIN rpt_coa($1) a ON a.AccountID = bl.AccountID
+    LEFT JOIN BudgetItems bi ON bi.BudgetLineID = bl.BudgetLineID AND NOT bi.IsDeleted AND bi.Month BETWEEN $3 AND $4
+  WHERE b.ClientID = $1 AND NOT b.IsDeleted
+    AND CASE WHEN coalesce($5, 0) > 0 THEN b.BudgetID = $5
+             ELSE b.BudgetID = (SELECT x.BudgetID FROM Budgets x WHERE x.ClientID = $1 AND x.Year = $2 AND NOT x.IsDeleted
+                                ORDER BY x.Approved DESC, x.BudgetID DESC LIMIT 1) END
+  GROUP BY a.AccountID, a.AccountNumber, a.AccountName, a.AccountType, a.ParentID, CASE WHEN $6 THEN coalesce(bl.CostCenterID, 0) ELSE 0 END
+  ORDER BY a.AccountNumber
+$$;
+
+-- The posted amounts (debits less credits) of a client's accounts in a period, per cost center when split.
+CREATE OR REPLACE FUNCTION rpt_balances(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp, p_ByCostCenter boolean)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, CostCenterID integer,
+  CostCenterName varchar, Balance numeric, TransactionCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.AccountNumber, a.AccountName, a.AccountType, a.ParentID, CASE WHEN $4 THEN coalesce(g.CostCenterID, 0) ELSE 0 END,
+         max(cc.CostCenterName)::varchar,
+         coalesce(sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END), 0)::numeric(19,4), count(g.GLID)::integer
+  FROM rpt_coa($1) a JOIN GeneralLedger g ON g.AccountID = a.AccountID AND NOT coalesce(g.IsDeleted, false) AND g.PostingDate BETWEEN $2 AND $3
+    LEFT JOIN CostCenters cc ON $4 AND cc.CostCenterID = g.CostCenterID
+  GROUP BY a.AccountID, a.AccountNumber, a.AccountName, a.AccountType, a.ParentID, CASE WHEN $4 THEN coalesce(g.CostCenterID, 0) ELSE 0 END
+  ORDER BY a.AccountNumber
+$$;
+
+-- "EXEC [PELRAVELLoadReportingAccountBalancesByRangeCC] <ClientID>, <Start>, <End>" -> the period's amounts per account and cost center.
+CREATE OR REPLACE FUNCTION PELRAVELLoadReportingAccountBalancesByRangeCC(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, CostCenterID integer,
+  CostCenterName varchar, Balance numeric, TransactionCount integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_balances($1, $2, $3, true) $$;
+
+-- "EXEC [LoadReportingAccountBudgetByRangeByID] <ClientID>, <Year>, <StartMonth>, <EndMonth>, <BudgetID>".
+CREATE OR REPLACE FUNCTION LoadReportingAccountBudgetByRangeByID(p_ClientID integer, p_Year integer, p_StartMonth integer, p_EndMonth integer, p_BudgetID integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, CostCenterID integer,
+  Year integer, BudgetedAmount numeric, Balance numeric, Used boolean)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_budget($1, $2, $3, $4, $5, false) $$;
+
+-- "EXEC [LoadReportingAccountBudgetedByRangeByBudgetID] <ClientID>, <Year>, <StartMonth>, <EndMonth>, <BudgetID>".
+CREATE OR REPLACE FUNCTION LoadReportingAccountBudgetedByRangeByBudgetID(p_ClientID integer, p_Year integer, p_StartMonth integer, p_EndMonth integer, p_BudgetID integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, CostCenterID integer,
+  Year integer, BudgetedAmount numeric, Balance numeric, Used boolean)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_budget($1, $2, $3, $4, $5, false) $$;
+
+-- "EXEC [PELRAVELLoadReportingAccountBudgetedByRange] <ClientID>, <StartMonth>, <EndMonth>, <BudgetID>".
+CREATE OR REPLACE FUNCTION PELRAVELLoadReportingAccountBudgetedByRange(p_ClientID integer, p_StartMonth integer, p_EndMonth integer, p_BudgetID integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, CostCenterID integer,
+  Year integer, BudgetedAmount numeric, Balance numeric, Used boolean)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_budget($1, NULL, $2, $3, $4, false) $$;
+
+-- "EXEC [PELRAVELLoadReportingAccountBudgetedByRangeCC] <ClientID>, <Year>, <StartMonth>, <EndMonth>" (the year's budget).
+CREATE OR REPLACE FUNCTION PELRAVELLoadReportingAccountBudgetedByRangeCC(p_ClientID integer, p_Year integer, p_StartMonth integer, p_EndMonth integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, CostCenterID integer,
+  Year integer, BudgetedAmount numeric, Balance numeric, Used boolean)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_budget($1, $2, $3, $4, 0, true) $$;
+
+-- "EXEC [PELRAVELLoadReportingAccountBudgetedByRangeByBudgetIDCC] <ClientID>, <Year>, <StartMonth>, <EndMonth>, <BudgetID>".
+CREATE OR REPLACE FUNCTION PELRAVELLoadReportingAccountBudgetedByRangeByBudgetIDCC(p_ClientID integer, p_Year integer, p_StartMonth integer, p_EndMonth integer, p_BudgetID integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, CostCenterID integer,
+  Year integer, BudgetedAmount numeric, Balance numeric, Used boolean)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_budget($1, $2, $3, $4, $5, true) $$;
+
+-- "EXEC [PELRAVELLoadReportingAccountBudgetByRangeByIDCC] <ClientID>, <Year>, <StartMonth>, <EndMonth>, <BudgetID>".
+CREATE OR REPLACE FUNCTION PELRAVELLoadReportingAccountBudgetByRangeByIDCC(p_ClientID integer, p_Year integer, p_StartMonth integer, p_EndMonth integer, p_BudgetID integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, CostCenterID integer,
+  Year integer, BudgetedAmount numeric, Balance numeric, Used boolean)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_budget($1, $2, $3, $4, $5, true) $$;
+
+-- "RPT_LoadAnnualBudget" (BudgetID) -> the budget's accounts with their year's amount.
+CREATE OR REPLACE FUNCTION RPT_LoadAnnualBudget(p_BudgetID integer)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, CostCenterID integer,
+  Year integer, BudgetedAmount numeric, AnnualAmount numeric, Used boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT r.AccountID, r.AccountNumber, r.AccountName, r.AccountType, r.ParentID, r.CostCenterID, r.Year, r.BudgetedAmount, r.Balance, r.Used
+  FROM Budgets b CROSS JOIN LATERAL rpt_budget(b.ClientID, b.Year, 1, 12, b.BudgetID, false) r WHERE b.BudgetID = $1
+$$;
+
+-- "EXEC [GetAccountBalanceByDateCC] <ClientID>, <AccountID>, <Date>" -> the account's balance before the date, per cost center.
+CREATE OR REPLACE FUNCTION GetAccountBalanceByDateCC(p_ClientID integer, p_AccountID integer, p_Date timestamp)
+RETURNS TABLE (AccountID integer, CostCenterID integer, Amount numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT g.AccountID, coalesce(g.CostCenterID, 0), sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END)::numeric(19,4)
+  FROM GeneralLedger g WHERE g.ClientID = $1 AND g.AccountID = $2 AND NOT coalesce(g.IsDeleted, false) AND g.PostingDate < $3
+  GROUP BY g.AccountID, coalesce(g.CostCenterID, 0) ORDER BY 2
+$$;
+
+-- The estimated balance of an account at the end of a year: what is posted through the year's end (per cost center).
+CREATE OR REPLACE FUNCTION rpt_prioryear(p_ClientID integer, p_AccountID integer, p_Year integer)
+RETURNS TABLE (AccountID integer, CostCenterID integer, Amount numeric)
+LANGUAGE sql STABLE AS $$ SELECT * FROM GetAccountBalanceByDateCC($1, $2, make_timestamp($3 + 1, 1, 1, 0, 0, 0)) $$;
+
+-- "EXEC [PriorYearEstBalanceCC] <ClientID>, <AccountID>, <Year>" -> per cost center.
+CREATE OR REPLACE FUNCTION PriorYearEstBalanceCC(p_ClientID integer, p_AccountID integer, p_Year integer)
+RETURNS TABLE (AccountID integer, CostCenterID integer, Amount numeric)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_prioryear($1, $2, $3) $$;
+
+-- "EXEC [PriorYearEstBalancePartialByCC] <ClientID>, <AccountID>, <Year>, <CostCenterID 0: all>" -> per cost center.
+CREATE OR REPLACE FUNCTION PriorYearEstBalancePartialByCC(p_ClientID integer, p_AccountID integer, p_Year integer, p_CostCenterID integer)
+RETURNS TABLE (AccountID integer, CostCenterID integer, Amount numeric)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_prioryear($1, $2, $3) r WHERE coalesce($4, 0) = 0 OR r.CostCenterID = $4 $$;
+
+-- "EXEC [PriorYearEstBalancePartial] <ClientID>, <AccountID>, <Year>, <CostCenterID 0: all>" -> the amount (scalar).
+CREATE OR REPLACE FUNCTION PriorYearEstBalancePartial(p_ClientID integer, p_AccountID integer, p_Year integer, p_CostCenterID integer)
+RETURNS TABLE (Amount numeric)
+LANGUAGE sql STABLE AS $$ SELECT coalesce(sum(r.Amount), 0)::numeric(19,4) FROM rpt_prioryear($1, $2, $3) r WHERE coalesce($4, 0) = 0 OR r.CostCenterID = $4 $$;
+
+-- "EXEC [PriorYearEstBalancePartialCC] <ClientID>, <AccountID>, <Year>, <CostCenterID>" -> the amount (scalar).
+CREATE OR REPLACE FUNCTION PriorYearEstBalancePartialCC(p_ClientID integer, p_AccountID integer, p_Year integer, p_CostCenterID integer)
+RETURNS TABLE (Amount numeric)
+LANGUAGE sql STABLE AS $$ SELECT coalesce(sum(r.Amount), 0)::numeric(19,4) FROM rpt_prioryear($1, $2, $3) r WHERE coalesce($4, 0) = 0 OR r.CostCenterID = $4 $$;
