@@ -896,7 +896,7 @@ LANGUAGE sql STABLE AS $$
   SELECT m.ProblemID, coalesce(m.WorkOrderNumber, m.ProblemID::text)::varchar, m.ProblemDate, m.Status, m.ClientID, c.ClientName::varchar,
          m.GroupID, g.GroupName::varchar, m.RefType, m.RefID, u.UnitNumber::varchar, u.LotNumber, u.Address1::varchar, r.DisplayName::varchar,
          coalesce(r.IsCurrent, true), ca.Name::varchar, ca.Description::text, k.CategoryName::varchar, i.ItemName::varchar,
-         (SELECT v.VendorName FROM Vendors v WHERE v.VendorID = m.VendorID)::varchar
+         (SELECT coalesce(v.CompanyName, v.VendorName) FROM Vendors v WHERE v.VendorID = m.VendorID)::varchar
   FROM MaintenanceProblems m JOIN Clients c ON c.ClientID = m.ClientID LEFT JOIN Groups g ON g.GroupID = m.GroupID
     LEFT JOIN Units u ON m.RefType = 3 AND u.UnitID = m.RefID
     LEFT JOIN rpt_homeowner_rows r ON r.UnitID = u.UnitID AND r.IsCurrent
@@ -1541,3 +1541,225 @@ LANGUAGE sql STABLE AS $$ SELECT coalesce(sum(r.Amount), 0)::numeric(19,4) FROM 
 CREATE OR REPLACE FUNCTION PriorYearEstBalancePartialCC(p_ClientID integer, p_AccountID integer, p_Year integer, p_CostCenterID integer)
 RETURNS TABLE (Amount numeric)
 LANGUAGE sql STABLE AS $$ SELECT coalesce(sum(r.Amount), 0)::numeric(19,4) FROM rpt_prioryear($1, $2, $3) r WHERE coalesce($4, 0) = 0 OR r.CostCenterID = $4 $$;
+
+-- ===== Payments, journal entries, web use, mailing, time and the lists across associations =====
+
+-- CalPayReport: "EXEC CPG_CalPayReport <ClientID>, <ExceptionsOnly 1/0>, <StartDate>, <EndDate>" -> the client's gateway payments of the
+-- period (only those not posted or reversed when exceptions only), with the payer, the account and its delinquency stage.
+CREATE OR REPLACE FUNCTION CPG_CalPayReport(p_ClientID integer, p_ExceptionsOnly integer, p_StartDate timestamp, p_EndDate timestamp)
+RETURNS TABLE (TransactionID varchar, TransactionDate timestamp, TransactionType varchar, ClientName varchar, Name varchar, AccountNumber varchar,
+  AccountNumberOnly varchar, UnitAddress varchar, LockboxCode varchar, Amount numeric, Fee numeric, TotalAmount numeric, ProviderStatus varchar,
+  Posted boolean, Reversed boolean, Exception varchar, DelinquencyStatus varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT g.TransactionID::varchar, g.TransactionDate, g.TransactionType::varchar, c.ClientName::varchar,
+         coalesce((SELECT ct.DisplayName FROM Contacts ct WHERE ct.ContactID = g.ContactID), r.DisplayName)::varchar,
+         concat_ws(' - ', r.AccountNumber, r.DisplayName)::varchar, r.AccountNumber::varchar, trim(concat_ws(' ', r.UnitNumber, r.Address1))::varchar,
+         g.LockboxCode::varchar, g.UnitAmount, coalesce(g.TotalAmount, 0) - coalesce(g.UnitAmount, 0), g.TotalAmount, g.Status::varchar,
+         coalesce(g.Posted, false), lower(coalesce(g.Status, '')) LIKE '%revers%',
+         (CASE WHEN g.UnitAccountID IS NULL OR r.UnitAccountID IS NULL THEN 'Account not found'
+               WHEN NOT coalesce(g.Posted, false) THEN 'Not posted' END)::varchar,
+         (SELECT s.StageName FROM Delinquencies d JOIN DelinquencyStages s ON s.StageID = d.StageID
+           WHERE d.UnitAccountID = g.UnitAccountID AND NOT d.IsDeleted AND coalesce(d.Closed, 0) = 0 ORDER BY d.DelinquencyID DESC LIMIT 1)::varchar
+  FROM GatewayTransactions g JOIN Clients c ON c.ClientID = g.ClientID LEFT JOIN rpt_homeowner_rows r ON r.UnitAccountID = g.UnitAccountID
+  WHERE (coalesce($1, 0) = 0 OR g.ClientID = $1) AND g.TransactionDate BETWEEN $3 AND $4
+    AND (coalesce($2, 0) = 0 OR NOT coalesce(g.Posted, false) OR r.UnitAccountID IS NULL OR lower(coalesce(g.Status, '')) LIKE '%revers%')
+  ORDER BY g.TransactionDate
+$$;
+
+-- AllJEReport: "GetAllJEReportData" (ClientID, StartDate, EndDate) -> every general ledger line of the client in the period.
+CREATE OR REPLACE FUNCTION GetAllJEReportData(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp)
+RETURNS TABLE (GLID integer, TransactionID integer, PostingDate timestamp, Account varchar, CostCenter varchar, Description varchar, Debit boolean, Amount numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT g.GLID, g.TransactionID, g.PostingDate, concat_ws(' - ', a.AccountNumber, a.AccountName)::varchar,
+         (SELECT concat_ws(' - ', cc.CostCenterNumber, cc.CostCenterName) FROM CostCenters cc WHERE cc.CostCenterID = g.CostCenterID)::varchar,
+         g.Description::varchar, g.Debit, g.Amount
+  FROM GeneralLedger g LEFT JOIN Accounts a ON a.AccountID = g.AccountID
+  WHERE g.ClientID = $1 AND NOT coalesce(g.IsDeleted, false) AND g.PostingDate BETWEEN $2 AND $3
+  ORDER BY g.PostingDate, g.TransactionID, g.GLID
+$$;
+
+-- CTAClientInformationReport: "GetCTAClientInformationReport" -> every association with its details.
+CREATE OR REPLACE FUNCTION GetCTAClientInformationReport()
+RETURNS TABLE (ClientID integer, ClientName varchar, LegalName varchar, ClientCode varchar, EIN varchar, Address varchar, City varchar,
+  State varchar, Zip varchar, Phone varchar, Manager varchar, Units integer, Active varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName::varchar, c.LegalName::varchar, c.ClientCode::varchar, c.EIN::varchar, c.OfficialAddress1::varchar,
+         c.OfficialCity::varchar, c.OfficialState::varchar, c.OfficialZip::varchar, c.OfficialPhone::varchar,
+         (SELECT trim(concat_ws(' ', e.FirstName, e.LastName)) FROM Employees e WHERE e.EmployeeID = c.ManagerID)::varchar,
+         (SELECT count(*)::integer FROM Units u WHERE u.ClientID = c.ClientID AND NOT u.IsDeleted),
+         (CASE WHEN coalesce(c.InActive, false) THEN 'No' ELSE 'Yes' END)::varchar
+  FROM Clients c WHERE NOT c.IsDeleted ORDER BY c.ClientName
+$$;
+
+-- The homeowners' web logins (a contact's first login) with their home: the web use reports read them.
+CREATE OR REPLACE VIEW rpt_web_logins AS
+  SELECT r.ClientID, r.ClientName, c.LegalName AS ClientLegalName, r.UnitAccountID, r.AccountNumber, r.DisplayName, r.UnitNumber, r.Address1, r.Address2,
+         r.City, r.State, r.ZipCode, r.MailingAddress1, r.MailingAddress2, r.MailingAddressUnitNumber, r.MailingCity, r.MailingState, r.MailingZipCode,
+         l.LoginID, l.UserName, l.Password
+  FROM rpt_homeowner_rows r JOIN Clients c ON c.ClientID = r.ClientID
+    JOIN Contacts ct ON ct.ContactID = r.ContactID JOIN Logins l ON l.LoginID = ct.LoginID1 AND NOT l.IsDeleted
+  WHERE r.IsCurrent;
+
+-- CaliberWebUsageReport: "EXEC [LoadCaliberWebUsageReportData] <ClientID>" -> the client's web users with their last login.
+CREATE OR REPLACE FUNCTION LoadCaliberWebUsageReportData(p_ClientID integer)
+RETURNS TABLE (LoginName varchar, Username varchar, LastLoggedIn timestamp, UnitNumber varchar, Address1 varchar, City varchar, State varchar, ZipCode varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT w.DisplayName::varchar, w.UserName::varchar, (SELECT max(g.DateCreated) FROM CaliberWebLoginLog g WHERE g.LoginID = w.LoginID),
+         w.UnitNumber::varchar, w.Address1::varchar, w.City::varchar, w.State::varchar, w.ZipCode::varchar
+  FROM rpt_web_logins w WHERE w.ClientID = $1 ORDER BY 3 DESC NULLS LAST, 1
+$$;
+
+-- CaliberWebUsageDetails: "EXEC [REPORT_GetCaliberWebUsageDetails] <Year>, <Month>, <ClientID 0: all>" -> each login of the month.
+CREATE OR REPLACE FUNCTION REPORT_GetCaliberWebUsageDetails(p_Year integer, p_Month integer, p_ClientID integer)
+RETURNS TABLE (Client varchar, Name varchar, Username varchar, LoginDate timestamp, LastLoggedInDate timestamp, UnitNumber varchar, Address1 varchar,
+  City varchar, State varchar, ZipCode varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT w.ClientName::varchar, w.DisplayName::varchar, w.UserName::varchar, g.DateCreated,
+         (SELECT max(x.DateCreated) FROM CaliberWebLoginLog x WHERE x.LoginID = w.LoginID), w.UnitNumber::varchar, w.Address1::varchar,
+         w.City::varchar, w.State::varchar, w.ZipCode::varchar
+  FROM CaliberWebLoginLog g JOIN rpt_web_logins w ON w.LoginID = g.LoginID
+  WHERE extract(year FROM g.DateCreated) = $1 AND extract(month FROM g.DateCreated) = $2 AND (coalesce($3, 0) = 0 OR w.ClientID = $3)
+  ORDER BY w.ClientName, g.DateCreated
+$$;
+
+-- CaliberWebUsageSummary: "EXEC [REPORT_GetCaliberWebUsageSummary] <Start>, <End>" -> each client's logins a month.
+CREATE OR REPLACE FUNCTION REPORT_GetCaliberWebUsageSummary(p_StartDate timestamp, p_EndDate timestamp)
+RETURNS TABLE (Client varchar, Year integer, Month integer, Logins integer, UniqueLogins integer)
+LANGUAGE sql STABLE AS $$
+  SELECT w.ClientName::varchar, extract(year FROM g.DateCreated)::integer, extract(month FROM g.DateCreated)::integer, count(*)::integer,
+         count(DISTINCT g.LoginID)::integer
+  FROM CaliberWebLoginLog g JOIN rpt_web_logins w ON w.LoginID = g.LoginID WHERE g.DateCreated BETWEEN $1 AND $2
+  GROUP BY 1, 2, 3 ORDER BY 1, 2, 3
+$$;
+
+-- CaliberWebUserNameReport: "EXEC [RPT_GetWebUIDPWDs]" -> every current account's web user name and password.
+CREATE OR REPLACE FUNCTION RPT_GetWebUIDPWDs()
+RETURNS TABLE (ClientName varchar, AccountNumber varchar, UserName varchar, Password varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT w.ClientName::varchar, w.AccountNumber::varchar, w.UserName::varchar, w.Password::varchar FROM rpt_web_logins w ORDER BY 1, 2
+$$;
+
+-- CaliberWebMailingReport: "EXEC [RPT_MailingReport]" -> every web user with its mailing and home address.
+CREATE OR REPLACE FUNCTION RPT_MailingReport()
+RETURNS TABLE (ClientLegalName varchar, CouponAccountNumber varchar, Recipient varchar, MailingUnitNumber varchar, MailingAddress1 varchar,
+  MailingAddress2 varchar, MailingCity varchar, MailingState varchar, MailingZip varchar, UnitNumber varchar, UnitAddress1 varchar,
+  UnitAddress2 varchar, UserName varchar, Password varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(w.ClientLegalName, w.ClientName)::varchar, w.AccountNumber::varchar, w.DisplayName::varchar, w.MailingAddressUnitNumber::varchar,
+         w.MailingAddress1::varchar, w.MailingAddress2::varchar, w.MailingCity::varchar, w.MailingState::varchar, w.MailingZipCode::varchar,
+         w.UnitNumber::varchar, w.Address1::varchar, w.Address2::varchar, w.UserName::varchar, w.Password::varchar
+  FROM rpt_web_logins w ORDER BY 1, 2
+$$;
+
+-- MailingMatrixReport: "EXEC [RPT_GetMailingMatrixReportDataForClientID] <ClientID>" -> each contact of the client's current accounts
+-- with how each kind of mail reaches it (Mail, Email, Both or None: its own setting, else the item's default).
+CREATE OR REPLACE FUNCTION RPT_GetMailingMatrixReportDataForClientID(p_ClientID integer)
+RETURNS TABLE (ContactID integer, AccountNumber varchar, DisplayName varchar, FirstName1 varchar, LastName1 varchar, IsOwner boolean,
+  IsRenter boolean, IsOccupant boolean, LotNumber integer, UnitNumber varchar, Address1 varchar, Address2 varchar,
+  Statements varchar, Coupons varchar, Delinquency varchar, Compliance varchar, Architectural varchar, Miscellaneous varchar)
+LANGUAGE sql STABLE AS $$
+  WITH m AS (
+    SELECT cr.ContactID, i.Correspondence,
+           CASE coalesce(CASE WHEN s.ID IS NOT NULL THEN (CASE WHEN s.Mail THEN 1 ELSE 0 END) + (CASE WHEN s.Email THEN 2 ELSE 0 END) END, i.DefaultBitmask)
+             WHEN 1 THEN 'Mail' WHEN 2 THEN 'Email' WHEN 3 THEN 'Both' ELSE 'None' END AS Way
+    FROM contact_rows cr JOIN MailingMatrixItems i ON NOT i.IsDeleted AND i.UserType = 0 AND i.ClientID IN (0, cr.ClientID)
+      LEFT JOIN MailingMatrixSettings s ON s.MailingMatrixID = i.MailingMatrixID AND s.RefID = cr.ContactID
+    WHERE cr.ClientID = $1)
+  SELECT cr.ContactID, ua.AccountNumber::varchar, cr.DisplayName::varchar, cr.FirstName1::varchar, cr.LastName1::varchar, coalesce(cr.IsOwner, false),
+         coalesce(cr.Renter, false), coalesce(cr.IsOccupant, false), u.LotNumber, u.UnitNumber::varchar, u.Address1::varchar, u.Address2::varchar,
+         (SELECT max(m.Way) FROM m WHERE m.ContactID = cr.ContactID AND m.Correspondence ILIKE '%statement%')::varchar,
+         (SELECT max(m.Way) FROM m WHERE m.ContactID = cr.ContactID AND m.Correspondence ILIKE '%coupon%')::varchar,
+         (SELECT max(m.Way) FROM m WHERE m.ContactID = cr.ContactID AND m.Correspondence ILIKE '%delinquen%')::varchar,
+         (SELECT max(m.Way) FROM m WHERE m.ContactID = cr.ContactID AND (m.Correspondence ILIKE '%complian%' OR m.Correspondence ILIKE '%violation%'))::varchar,
+         (SELECT max(m.Way) FROM m WHERE m.ContactID = cr.ContactID AND m.Correspondence ILIKE '%architect%')::varchar,
+         (SELECT max(m.Way) FROM m WHERE m.ContactID = cr.ContactID AND m.Correspondence !~* '(statement|coupon|delinquen|complian|violation|architect)')::varchar
+  FROM contact_rows cr JOIN UnitAccounts ua ON ua.UnitAccountID = cr.UnitAccountID JOIN Units u ON u.UnitID = cr.UnitID
+  WHERE cr.ClientID = $1 AND cr.IsCurrent ORDER BY u.LotNumber, u.UnitNumber, cr.IsPrimary DESC
+$$;
+
+-- MutualPayVendorsReport, ApVendorReport: "RPT_MutualPayVendors" -> the vendors paid electronically, with their bank details.
+CREATE OR REPLACE FUNCTION RPT_MutualPayVendors()
+RETURNS TABLE (ClientID integer, VendorID integer, VendorName varchar, CompanyName varchar, VendorCode varchar, ACHBankName varchar,
+  ACHRoutingNumber varchar, ACHAccountNumber varchar, Active boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(v.RefID, 0), v.VendorID, v.VendorName::varchar, v.CompanyName::varchar, v.VendorCode::varchar, v.ACHBankName::varchar,
+         v.ACHRoutingNumber::varchar, v.ACHAccountNumber::varchar, coalesce(v.IsActive, true)
+  FROM Vendors v WHERE NOT v.IsDeleted AND coalesce(v.ACHActive, false) ORDER BY v.VendorName
+$$;
+
+-- TimeTrackingReport: "TT_GetTimeTrackingReport" (StartDate, EndDate) -> the time entries of the period by client and worker.
+CREATE OR REPLACE FUNCTION TT_GetTimeTrackingReport(p_StartDate timestamp, p_EndDate timestamp)
+RETURNS TABLE (TimeID integer, ClientID integer, ClientName varchar, EntryDate timestamp, WorkUserName varchar, Description varchar, TimeSpent numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT t.TimeID, t.ClientID, c.ClientName::varchar, t.EntryDate,
+         (SELECT trim(concat_ws(' ', e.FirstName, e.LastName)) FROM Employees e WHERE e.EmployeeID = t.WorkUserID)::varchar,
+         t.Description::varchar, t.TimeSpan::numeric
+  FROM TimeEntries t LEFT JOIN Clients c ON c.ClientID = t.ClientID
+  WHERE NOT coalesce(t.IsDeleted, false) AND t.EntryDate BETWEEN $1 AND $2 ORDER BY c.ClientName, t.EntryDate
+$$;
+
+-- VacantClosings: "EXEC [GetVacantClosingsReportData] <Start>, <End>" -> the homes whose vacancy changed in the period.
+CREATE OR REPLACE FUNCTION GetVacantClosingsReportData(p_StartDate timestamp, p_EndDate timestamp)
+RETURNS TABLE (ClientID integer, ClientName varchar, UnitID integer, LotNumber integer, UnitNumber varchar, Address1 varchar, Vacant boolean, VacancyChangeDate timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT u.ClientID, c.ClientName::varchar, u.UnitID, u.LotNumber, u.UnitNumber::varchar, u.Address1::varchar, coalesce(u.Vacant, false), u.VacancyChangeDate
+  FROM Units u JOIN Clients c ON c.ClientID = u.ClientID
+  WHERE NOT u.IsDeleted AND u.VacancyChangeDate BETWEEN $1 AND $2 ORDER BY c.ClientName, u.VacancyChangeDate
+$$;
+
+-- VacantClosings: "EXEC [GetVacancyCounts] <Start>, <End>" -> each client's homes: all, vacant now, vacant before the period, changed in it.
+CREATE OR REPLACE FUNCTION GetVacancyCounts(p_StartDate timestamp, p_EndDate timestamp)
+RETURNS TABLE (ClientID integer, TotalCount integer, VacantCount integer, PreviousVacantCount integer, VacantChangeCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT u.ClientID, count(*)::integer, count(*) FILTER (WHERE coalesce(u.Vacant, false))::integer,
+         count(*) FILTER (WHERE coalesce(u.Vacant, false) <> coalesce(u.VacancyChangeDate BETWEEN $1 AND $2, false))::integer,
+         count(*) FILTER (WHERE u.VacancyChangeDate BETWEEN $1 AND $2)::integer
+  FROM Units u WHERE NOT u.IsDeleted GROUP BY u.ClientID ORDER BY 1
+$$;
+
+-- HomeLevelClientActivityReport: "LoadHomeLevelReportingClientAccountActivity" (AccountNumber, StartDate, EndDate, UserID) -> the account of
+-- that number in each client: balance before the period, debits, credits, net change and balance at its end.
+CREATE OR REPLACE FUNCTION LoadHomeLevelReportingClientAccountActivity(p_AccountNumber varchar, p_StartDate timestamp, p_EndDate timestamp, p_UserID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, AccountID integer, BeginBalance numeric, TotalDebit numeric, TotalCredit numeric, NetChange numeric, Balance numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName::varchar, a.AccountID, x.B, x.D, x.C, x.D - x.C, x.B + x.D - x.C
+  FROM Accounts a JOIN Clients c ON c.ClientID = a.ClientID AND NOT c.IsDeleted
+    CROSS JOIN LATERAL (SELECT coalesce(sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END) FILTER (WHERE g.PostingDate < $2), 0)::numeric(19,4) AS B,
+                               coalesce(sum(g.Amount) FILTER (WHERE g.Debit AND g.PostingDate BETWEEN $2 AND $3), 0)::numeric(19,4) AS D,
+                               coalesce(sum(g.Amount) FILTER (WHERE NOT g.Debit AND g.PostingDate BETWEEN $2 AND $3), 0)::numeric(19,4) AS C
+                        FROM GeneralLedger g WHERE g.AccountID = a.AccountID AND NOT coalesce(g.IsDeleted, false)) x
+  WHERE a.AccountNumber = $1 AND NOT coalesce(a.IsDeleted, false) ORDER BY c.ClientName
+$$;
+
+-- HomeLevelClientGLBalanceReport: "LoadHomeLevelReportingClientGLAccountBalances" (AccountNumber, EndDate, UserID) -> that account's
+-- balance at the date in each client.
+CREATE OR REPLACE FUNCTION LoadHomeLevelReportingClientGLAccountBalances(p_AccountNumber varchar, p_EndDate timestamp, p_UserID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, AccountID integer, Balance numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT r.ClientID, r.ClientName, r.AccountID, r.Balance FROM LoadHomeLevelReportingClientAccountActivity($1, $2, $2, $3) r
+$$;
+
+-- HomeBankInfoReport: "EXEC [REPORT_HomeBankInfo] <BankID>, <Date>" -> the bank's accounts in each client with their balance at the date.
+CREATE OR REPLACE FUNCTION REPORT_HomeBankInfo(p_BankID integer, p_Date timestamp)
+RETURNS TABLE (ClientID integer, ClientName varchar, Account varchar, BankAccountNumber varchar, RoutingNumber varchar, Balance numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName::varchar, concat_ws(' - ', a.AccountNumber, a.AccountName)::varchar, a.BankAccountNumber::varchar,
+         b.RoutingNumber::varchar,
+         coalesce((SELECT sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END) FROM GeneralLedger g
+                   WHERE g.AccountID = a.AccountID AND NOT coalesce(g.IsDeleted, false) AND g.PostingDate <= $2), 0)::numeric(19,4)
+  FROM Accounts a JOIN Clients c ON c.ClientID = a.ClientID AND NOT c.IsDeleted JOIN Banks b ON b.BankID = a.BankID
+  WHERE a.BankID = $1 AND NOT coalesce(a.IsDeleted, false) ORDER BY c.ClientName, a.AccountNumber
+$$;
+
+-- MaintenanceCompanyInvoiceReport: "LoadMaintenanceCoInvoiceReportData" (StartDate, EndDate) -> the invoices of the period from vendors that
+-- are maintenance companies.
+CREATE OR REPLACE FUNCTION LoadMaintenanceCoInvoiceReportData(p_StartDate timestamp, p_EndDate timestamp)
+RETURNS TABLE (InvoiceID integer, ClientID integer, ClientName varchar, PayeeName varchar, InvoiceNumber varchar, InvoiceDate timestamp,
+  Amount numeric, HomeownerBillable boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT i.InvoiceID, i.ClientID, c.ClientName::varchar, coalesce(v.CompanyName, v.VendorName)::varchar, i.InvoiceNumber::varchar, i.InvoiceDate, i.Amount,
+         EXISTS (SELECT 1 FROM MaintenanceProblems m WHERE m.VendorID = v.VendorID AND m.ClientID = i.ClientID AND coalesce(m.HomeownerBillable, false))
+  FROM Invoices i JOIN Vendors v ON v.VendorID = i.PayeeID AND coalesce(v.MaintenanceCompany, false) JOIN Clients c ON c.ClientID = i.ClientID
+  WHERE i.PayeeType = 14 AND NOT coalesce(i.IsDeleted, false) AND NOT coalesce(i.Voided, false) AND i.InvoiceDate BETWEEN $1 AND $2
+  ORDER BY c.ClientName, i.InvoiceDate
+$$;
