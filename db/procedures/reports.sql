@@ -1763,3 +1763,85 @@ LANGUAGE sql STABLE AS $$
   WHERE i.PayeeType = 14 AND NOT coalesce(i.IsDeleted, false) AND NOT coalesce(i.Voided, false) AND i.InvoiceDate BETWEEN $1 AND $2
   ORDER BY c.ClientName, i.InvoiceDate
 $$;
+
+-- ===== Sign-in sheets, custom field lists, the corporate AR aging =====
+
+-- SignInSheet: "EXEC [LoadSignInSheetData] <ClientID>, <Prefix 1/0>, <ActualDelinqPrefix True/False>" -> each contact of the client's current
+-- accounts with its home, balance, and whether the home has open violations or the account an open delinquency (the report marks them).
+CREATE OR REPLACE FUNCTION LoadSignInSheetData(p_ClientID integer, p_Prefix integer, p_ActualDelinqPrefix boolean)
+RETURNS TABLE (UnitAccountID integer, GroupID integer, LotNumber integer, Block varchar, UnitNumber varchar, DistrictNumber varchar, Address varchar,
+  MailingAddress varchar, MailingUnitNumber varchar, DisplayName varchar, FirstName varchar, MiddleInitial varchar, LastName varchar, Entity varchar,
+  UseDisplayName boolean, Email varchar, Phone varchar, IsPrimary boolean, StartDate timestamp, PercentOwnership float8, Balance numeric,
+  IsNonCompliant boolean, IsActuallyDelinquent boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT cr.UnitAccountID, cr.GroupID, u.LotNumber, u.Block::varchar, u.UnitNumber::varchar, u.DistrictNumber::varchar, u.Address1::varchar,
+         CASE WHEN coalesce(cr.SameAsUnit, true) THEN u.Address1 ELSE cr.Address1 END::varchar,
+         CASE WHEN coalesce(cr.SameAsUnit, true) THEN u.UnitNumber ELSE cr.UnitNumber END::varchar,
+         cr.DisplayName::varchar, cr.FirstName1::varchar, cr.MiddleInitial1::varchar, cr.LastName1::varchar, cr.Entity::varchar,
+         coalesce(cr.Entity, '') <> '' OR coalesce(cr.LastName1, '') = '', cr.Email1::varchar, cr.PrimaryPhone::varchar,
+         coalesce(cr.IsPrimary, false), cr.StartDate, u.PercentOwnership, ua_balance(cr.UnitAccountID),
+         EXISTS (SELECT 1 FROM Violations v WHERE v.UnitID = u.UnitID AND NOT v.IsDeleted AND v.Status NOT IN (1, 3)),
+         EXISTS (SELECT 1 FROM Delinquencies d WHERE d.UnitAccountID = cr.UnitAccountID AND NOT d.IsDeleted AND coalesce(d.Closed, 0) = 0)
+  FROM contact_rows cr JOIN Units u ON u.UnitID = cr.UnitID
+  WHERE cr.ClientID = $1 AND cr.IsCurrent AND coalesce(cr.IsOwner, true)
+  ORDER BY cr.GroupID, u.LotNumber, u.UnitNumber, cr.IsPrimary DESC
+$$;
+
+-- SignInSheet: "EXEC GetGroupNameString <GroupID>" -> the group's name (scalar).
+CREATE OR REPLACE FUNCTION GetGroupNameString(p_GroupID integer) RETURNS TABLE (GroupName varchar)
+LANGUAGE sql STABLE AS $$ SELECT g.GroupName::varchar FROM Groups g WHERE g.GroupID = $1 $$;
+
+-- frmReportDefinition: "EXEC [LoadAllClientCustomFieldsForReports]" -> every custom field type with the kind of record it is for
+-- (TargetRefType: 3 home, 13 account, 24 contact, ...).
+CREATE OR REPLACE FUNCTION LoadAllClientCustomFieldsForReports()
+RETURNS TABLE (CFTypeID integer, CFDisplayName varchar, TargetRefType integer, ClientID integer, CFDataType integer)
+LANGUAGE sql STABLE AS $$
+  SELECT t.ID, t.CFDisplayName::varchar, t.CFTargetRefTypeID, t.ClientID, t.CFDataType::integer
+  FROM CFTypes t WHERE NOT coalesce(t.IsDeleted, false) ORDER BY t.CFDisplayName
+$$;
+
+-- frmReportDefinition: "EXEC [LoadUnitUnitAccountContactCustomFields]" -> the custom field types of homes, accounts and contacts.
+CREATE OR REPLACE FUNCTION LoadUnitUnitAccountContactCustomFields()
+RETURNS TABLE (CFTypeID integer, CFDisplayName varchar, TargetRefType integer, ClientID integer, CFDataType integer)
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM LoadAllClientCustomFieldsForReports() f WHERE f.TargetRefType IN (3, 13, 24)
+$$;
+
+-- CorporateAccountARAgingReport: "EXEC [dbo].[CorporateAccountARAgingReport] <ClientID>, <UserID>, '<AsOf>'" -> three results, as cursors:
+-- each account owing (TotalDue; its amounts by age: CurrentBalance, 30Days, 60Days, 90Days), the totals with counts, and the amounts by
+-- posting code. An amount's age is the days from its posting to the date (current under 30).
+CREATE OR REPLACE FUNCTION CorporateAccountARAgingReport(p_ClientID integer, p_UserID integer, p_AsOf timestamp)
+RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+DECLARE
+  q text := 'SELECT r.UnitAccountID, r.AccountNumber, r.DisplayName, pc.PostingCode, t.Amount,
+               CASE WHEN t.PostingDate > $2 - interval ''30 days'' THEN 0 WHEN t.PostingDate > $2 - interval ''60 days'' THEN 1
+                    WHEN t.PostingDate > $2 - interval ''90 days'' THEN 2 ELSE 3 END AS Age
+             FROM ARTransactions t JOIN rpt_homeowner_rows r ON r.UnitAccountID = t.UnitAccountID
+               LEFT JOIN PostingCodes pc ON pc.PostingCodeID = t.PostingCodeID
+             WHERE r.ClientID = $1 AND NOT t.IsDeleted AND t.PostingDate <= $2';
+BEGIN
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'corporatearaging_accounts') THEN EXECUTE 'CLOSE corporatearaging_accounts'; END IF;
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'corporatearaging_totals') THEN EXECUTE 'CLOSE corporatearaging_totals'; END IF;
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'corporatearaging_postingcodes') THEN EXECUTE 'CLOSE corporatearaging_postingcodes'; END IF;
+  EXECUTE 'DECLARE corporatearaging_accounts CURSOR WITH HOLD FOR
+    SELECT a.UnitAccountID, a.DisplayName AS ClientName, a.AccountNumber AS Account, sum(a.Amount) AS TotalDue,
+           coalesce(sum(a.Amount) FILTER (WHERE a.Age = 0), 0) AS CurrentBalance, coalesce(sum(a.Amount) FILTER (WHERE a.Age = 1), 0) AS "30Days",
+           coalesce(sum(a.Amount) FILTER (WHERE a.Age = 2), 0) AS "60Days", coalesce(sum(a.Amount) FILTER (WHERE a.Age = 3), 0) AS "90Days"
+    FROM (' || q || ') a GROUP BY a.UnitAccountID, a.DisplayName, a.AccountNumber HAVING sum(a.Amount) <> 0 ORDER BY a.AccountNumber' USING p_ClientID, p_AsOf;
+  EXECUTE 'DECLARE corporatearaging_totals CURSOR WITH HOLD FOR
+    SELECT sum(x.TotalDue) AS Totals, sum(x.C) AS TotalCurrent, sum(x.D30) AS Total30Days, sum(x.D60) AS Total60Days, sum(x.D90) AS Total90Days,
+           count(*) AS TotalCount, count(*) FILTER (WHERE x.C <> 0) AS CurrentBalanceCount, count(*) FILTER (WHERE x.D30 <> 0) AS "30DaysbalanceCount",
+           count(*) FILTER (WHERE x.D60 <> 0) AS "60DaysbalanceCount", count(*) FILTER (WHERE x.D90 <> 0) AS "90DaysbalanceCount"
+    FROM (SELECT a.UnitAccountID, sum(a.Amount) AS TotalDue, coalesce(sum(a.Amount) FILTER (WHERE a.Age = 0), 0) AS C,
+                 coalesce(sum(a.Amount) FILTER (WHERE a.Age = 1), 0) AS D30, coalesce(sum(a.Amount) FILTER (WHERE a.Age = 2), 0) AS D60,
+                 coalesce(sum(a.Amount) FILTER (WHERE a.Age = 3), 0) AS D90
+          FROM (' || q || ') a GROUP BY a.UnitAccountID HAVING sum(a.Amount) <> 0) x' USING p_ClientID, p_AsOf;
+  EXECUTE 'DECLARE corporatearaging_postingcodes CURSOR WITH HOLD FOR
+    SELECT coalesce(a.PostingCode, '''') AS PostingCode, coalesce(sum(a.Amount) FILTER (WHERE a.Age = 0), 0) AS CurrentBalance,
+           coalesce(sum(a.Amount) FILTER (WHERE a.Age = 1), 0) AS "30DaysPC", coalesce(sum(a.Amount) FILTER (WHERE a.Age = 2), 0) AS "60DaysPC",
+           coalesce(sum(a.Amount) FILTER (WHERE a.Age = 3), 0) AS "90DaysPC"
+    FROM (' || q || ') a GROUP BY 1 ORDER BY 1' USING p_ClientID, p_AsOf;
+  RETURN NEXT 'corporatearaging_accounts';
+  RETURN NEXT 'corporatearaging_totals';
+  RETURN NEXT 'corporatearaging_postingcodes';
+END $$;
