@@ -64,6 +64,37 @@ Public Class ReportRunnerJobTests
         Assert.Contains("Awaiting Validation", report.mHTML)
     End Sub
 
+    ' Owner ledgers (OwnerLedgerOutput), transaction accounts combined: each current account of the sample book gets its
+    ' ledger with its transactions.
+    <Fact>
+    Public Sub OwnerLedgers_ListEachAccountWithItsTransactions()
+        Dim er As String = ""
+        Dim report As New Reports.OwnerLedgerOutput(ReportRun.Cp(), 1, "Willow Creek HOA", True, True, False, False, #1/1/2026#, #12/31/2026#,
+                                                    "", "ZZZZ", True, New ArrayList From {1}, False, True, Nothing)
+        Assert.True(report.RunReport(er), er)
+        Assert.Contains("WCH-0003", report.mHTML)
+        Assert.Contains("Quarterly Assessment", report.mHTML)
+    End Sub
+
+    ' The master report list (frmClientReportsConfigurator's save): a report disabled there is left out of the report runner's list.
+    <Fact>
+    Public Sub AReportDisabledInTheMasterList_IsLeftOutOfTheReportList()
+        Dim er As String = ""
+        Assert.True(mDB.Data.ExecuteSQL("DELETE FROM Client_Reports", er), er)
+        Assert.True(New Reports.ReportObj(-2, "Balance Sheet", "", True, 0).Save(er), er)
+        RunSta(Sub()
+                   Using f As New Form(), grid As New DataGridView()
+                       grid.Columns.Add("Name", "Name")
+                       grid.Columns.Add("Description", "Description")
+                       f.Controls.Add(grid)
+                       Reports.Globals.LoadReportsDataGrid(f, Nothing, grid, False, "", 1, False, False)
+                       Dim names = grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)).ToList()
+                       Assert.Contains("AP Aging Report", names)
+                       Assert.DoesNotContain("Balance Sheet", names)
+                   End Using
+               End Sub)
+    End Sub
+
     ' The program's UI thread is single-threaded apartment: the forms are built on such a thread.
     Private Shared Sub RunSta(body As Action)
         Dim failure As Exception = Nothing
