@@ -58,7 +58,9 @@ ALTER TABLE Client_Reports ADD COLUMN IF NOT EXISTS Disabled boolean NOT NULL DE
 ALTER TABLE Client_Reports ADD COLUMN IF NOT EXISTS DisplayOrder integer NOT NULL DEFAULT 0;
 ALTER TABLE Client_Reports ADD COLUMN IF NOT EXISTS IsDeleted boolean NOT NULL DEFAULT false;
 
--- The board packet's architectural counts read an application's status and start (ArchitecturalItem's row).
+-- The board packet's architectural counts read an application's status and start (ArchitecturalItem's row). The table's
+-- other columns come in 9-work-queues-columns.sql, loaded after this file.
+CREATE TABLE IF NOT EXISTS ArchitecturalItems (ArchitecturalID serial PRIMARY KEY);
 ALTER TABLE ArchitecturalItems ADD COLUMN IF NOT EXISTS ProcessID integer;
 ALTER TABLE ArchitecturalItems ADD COLUMN IF NOT EXISTS RequestTypeID integer;
 ALTER TABLE ArchitecturalItems ADD COLUMN IF NOT EXISTS ProcessStartDate timestamp;
