@@ -829,69 +829,6 @@ RETURNS integer LANGUAGE sql AS $$
   SELECT 0;
 $$;
 
--- frmTransactionAccount, frmRentalUnitTransactionAccount, frmDelinquencyViewer (starting a delinquency):
--- "EXEC [LoadClientDelinquencySettingsByClient] clientID" -> the client's process links (DPLinks) and fee type
--- links (DFTLinks) to posting codes: two result sets, each handed over as a cursor.
-CREATE OR REPLACE FUNCTION LoadClientDelinquencySettingsByClient(p_ClientID integer)
-RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
-BEGIN
-  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadclientdelinquencysettingsbyclient_dp') THEN EXECUTE 'CLOSE loadclientdelinquencysettingsbyclient_dp'; END IF;
-  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadclientdelinquencysettingsbyclient_dft') THEN EXECUTE 'CLOSE loadclientdelinquencysettingsbyclient_dft'; END IF;
-  EXECUTE format('DECLARE loadclientdelinquencysettingsbyclient_dp CURSOR WITH HOLD FOR
-    SELECT l.DelinquencyProcessID, l.ClientID, l.PostingCodeID FROM LinkClientPCtoDelinquencyProcess l WHERE l.ClientID = %s ORDER BY l.DelinquencyProcessID', COALESCE(p_ClientID, 0));
-  EXECUTE format('DECLARE loadclientdelinquencysettingsbyclient_dft CURSOR WITH HOLD FOR
-    SELECT l.FeeTypeID, l.ClientID, l.PostingCodeID FROM LinkClientPCtoDelinquencyFeeType l WHERE l.ClientID = %s ORDER BY l.FeeTypeID', COALESCE(p_ClientID, 0));
-  RETURN NEXT 'loadclientdelinquencysettingsbyclient_dp';
-  RETURN NEXT 'loadclientdelinquencysettingsbyclient_dft';
-END $$;
-
--- The same callers, FrmGroupedDelinquency: "EXEC [LoadClientProcessOverride] clientID, processID" -> the client's
--- override of the process (days to start, balances, fee cost center).
-CREATE OR REPLACE FUNCTION LoadClientProcessOverride(p_ClientID integer, p_ProcessID integer)
-RETURNS TABLE (ID integer, ClientID integer, DelinquencyProcessID integer, DaysToStartProcess integer, MinimumBalance numeric(19,4),
-               MaximumBalance numeric(19,4), FeeCostCenterOption integer, FeeCostCenterID integer)
-LANGUAGE sql AS $$
-  SELECT o.ID, o.ClientID, o.DelinquencyProcessID, o.DaysToStartProcess, o.MinimumBalance, o.MaximumBalance, COALESCE(o.FeeCostCenterOption, 0), COALESCE(o.FeeCostCenterID, 0)
-  FROM DelinquencyProcessOverrides o
-  WHERE o.ClientID = p_ClientID AND o.DelinquencyProcessID = p_ProcessID AND NOT COALESCE(o.IsDeleted, false) ORDER BY o.ID;
-$$;
-
--- The same callers, ArchitecturalProcess: "EXEC [LoadClientDelinquencyOverrides] clientID" -> the client's stage
--- overrides, with the template's name and the stage's master order.
-CREATE OR REPLACE FUNCTION LoadClientDelinquencyOverrides(p_ClientID integer)
-RETURNS TABLE (OverrideID integer, StageID integer, ClientID integer, ProcessID integer, Excluded boolean, SendLetter boolean, SendLetterOptional boolean,
-               SendStatement boolean, SendStatementOptional boolean, StatementHold boolean, StatementNote text, IncludeCoupon boolean, OverrideMailMatrix boolean,
-               TemplateID integer, TemplateName varchar, AssessFine boolean, FollowUpDays integer, DisplayOrder integer, MasterDisplayOrder integer,
-               DoNotAcceptPayment boolean, DoNotAllowWebLogin boolean, ShowOnReports boolean, ManualStage boolean, ResaleStatusID integer, AutoClose integer,
-               SendToAllAddressess boolean, CollateStatementsAndLetters boolean, CalculationType integer, AdvanceIf boolean, AdvanceMinimumAmount numeric(19,4),
-               RepeatIf boolean, RepeatMinimumAmount numeric(19,4), NoActionIf boolean, NoActionMinimumAmount numeric(19,4), SendToiColligo boolean,
-               iColligoFirmID integer, DoNotSendViolation boolean, MailingType integer)
-LANGUAGE sql AS $$
-  SELECT o.OverrideID, o.StageID, o.ClientID, o.ProcessID, COALESCE(o.Excluded, false), COALESCE(o.SendLetter, false), COALESCE(o.SendLetterOptional, false),
-         COALESCE(o.SendStatement, false), COALESCE(o.SendStatementOptional, false), COALESCE(o.StatementHold, false), COALESCE(o.StatementNote, ''),
-         COALESCE(o.IncludeCoupon, false), COALESCE(o.OverrideMailMatrix, false), COALESCE(o.TemplateID, 0), COALESCE(t.Name, '')::varchar,
-         COALESCE(o.AssessFine, false), COALESCE(o.FollowUpDays, 0), COALESCE(o.DisplayOrder, 0), COALESCE(s.MasterDisplayOrder, s.DisplayOrder, 0),
-         COALESCE(o.DoNotAcceptPayment, false), COALESCE(o.DoNotAllowWebLogin, false), COALESCE(o.ShowOnReports, false), COALESCE(o.ManualStage, false),
-         COALESCE(o.ResaleStatusID, 0), COALESCE(o.AutoClose, 0), COALESCE(o.SendToAllAddressess, false), COALESCE(o.CollateStatementsAndLetters, false),
-         COALESCE(o.CalculationType, 0), COALESCE(o.AdvanceIf, false), COALESCE(o.AdvanceMinimumAmount, 0), COALESCE(o.RepeatIf, false),
-         COALESCE(o.RepeatMinimumAmount, 0), COALESCE(o.NoActionIf, false), COALESCE(o.NoActionMinimumAmount, 0), COALESCE(o.SendToiColligo, false),
-         COALESCE(o.iColligoFirmID, 0), COALESCE(o.DoNotSendViolation, false), COALESCE(o.MailingType, 0)
-  FROM DelinquencyOverrides o LEFT JOIN DelinquencyStages s ON s.StageID = o.StageID LEFT JOIN Templates t ON t.TemplateID = o.TemplateID
-  WHERE o.ClientID = p_ClientID AND o.StageID IS NOT NULL AND NOT COALESCE(o.IsDeleted, false)
-  ORDER BY o.ProcessID, o.DisplayOrder, o.StageID;
-$$;
-
--- The same callers: "EXEC [LoadAllClientDelinquencyStageFeeOverrides] clientID" -> the client's fee overrides of every stage.
-CREATE OR REPLACE FUNCTION LoadAllClientDelinquencyStageFeeOverrides(p_ClientID integer)
-RETURNS TABLE (OverrideID integer, ClientID integer, FeeID integer, FeeTypeID integer, FeeTypeName varchar, ProcessID integer, StageID integer, Description varchar,
-               Amount numeric(19,4), OriginalAmount numeric(19,4), Percentage numeric(19,4), PercentageAmount numeric(19,4), Included boolean)
-LANGUAGE sql AS $$
-  SELECT o.OverrideID, o.ClientID, o.FeeID, o.FeeTypeID, ft.FeeTypeName, o.ProcessID, o.StageID, o.Description, o.Amount,
-         COALESCE(f.Amount, o.Amount), o.Percentage, COALESCE(o.PercentageAmount, o.Amount), COALESCE(o.Included, true)
-  FROM DelinquencyStageFeeOverrides o LEFT JOIN DelinquencyFeeTypes ft ON ft.FeeTypeID = o.FeeTypeID LEFT JOIN DelinquencyStageFees f ON f.FeeID = o.FeeID
-  WHERE o.ClientID = p_ClientID AND NOT COALESCE(o.IsDeleted, false) ORDER BY o.StageID, o.OverrideID;
-$$;
-
 -- frmTransactionAccount, frmRentalUnitTransactionAccount, Statements, PrintEngine (coupons): "EXEC [LoadDefaultAutomationBankAccount]
 -- clientID" -> the bank of the client's first active operating bank account, its name as the legal name on the remit block.
 CREATE OR REPLACE FUNCTION LoadDefaultAutomationBankAccount(p_ClientID integer)
@@ -942,12 +879,6 @@ LANGUAGE sql AS $$
     FROM BillingRecords b WHERE NOT COALESCE(b.IsDeleted, false) AND COALESCE(b.EndDate, 'infinity') > p_Today::date) x
   WHERE x.PostingDate IS NOT NULL AND (p_All = 1 OR x.PostingDate <= p_Today::date + COALESCE(p_Days, 0))
   ORDER BY x.ClientID, x.Name, x.BillingRecordID;
-$$;
-
--- frmBillingPreviewDX: "LoadPostingCode" (@PostingCodeID) -> the posting code.
-CREATE OR REPLACE FUNCTION LoadPostingCode(p_PostingCodeID integer)
-RETURNS SETOF PostingCodes LANGUAGE sql AS $$
-  SELECT * FROM PostingCodes WHERE PostingCodeID = p_PostingCodeID;
 $$;
 
 -- frmBillingPreviewDX (removing a billing record import): "DeleteImportProcess" (@ImportDefinitionID, @UserID) -> the import
@@ -1023,17 +954,6 @@ LANGUAGE sql AS $$
   FROM UnitAccounts p JOIN Units u ON u.GroupID = p.GroupID AND NOT COALESCE(u.IsDeleted, false)
   WHERE p.ClientID = p_ClientID AND p.GroupID > 0 AND NOT COALESCE(p.IsDeleted, false)
   ORDER BY p.UnitAccountID, u.UnitID;
-$$;
-
--- BillingRecord (a rental owner record with a fee code): "[LoadRentalMgmtFeeTypesForBilling]" (@ClientID, @SystemRentalFeeTypeID)
--- -> the client's homes' management fees of that kind (FeeType, Amount, MinimumAmount per UnitID).
-CREATE OR REPLACE FUNCTION LoadRentalMgmtFeeTypesForBilling(p_ClientID integer, p_SystemRentalFeeTypeID integer)
-RETURNS TABLE (RentalFeeID integer, UnitID integer, FeeType integer, Amount numeric(19,4), MinimumAmount numeric(19,4), SystemRentalFeeTypeID integer)
-LANGUAGE sql AS $$
-  SELECT f.RentalFeeID, f.UnitID, COALESCE(f.FeeType, 0), COALESCE(f.Amount, 0), COALESCE(f.MinimumAmount, 0), f.SystemRentalFeeTypeID
-  FROM RentalMgmtFees f JOIN Units u ON u.UnitID = f.UnitID AND u.ClientID = p_ClientID
-  WHERE f.SystemRentalFeeTypeID = p_SystemRentalFeeTypeID AND NOT COALESCE(f.IsDeleted, false)
-  ORDER BY f.UnitID, f.RentalFeeID;
 $$;
 
 -- ===================================================================== statements (bill-ledger)
@@ -1281,29 +1201,6 @@ LANGUAGE sql AS $$
   ORDER BY c.CategoryName, a.AccountNumber;
 $$;
 
--- Income statements, budget comparisons: "EXEC [LoadReportingAccountBalancesByRange] clientID, start, end".
-CREATE OR REPLACE FUNCTION LoadReportingAccountBalancesByRange(p_ClientID integer, p_Start timestamp, p_End timestamp)
-RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer, AccountType varchar, ParentID integer,
-               CategoryID integer, CategoryName varchar, DisplayOrder integer, Reserve boolean, CostCenterID integer, CostCenterName varchar,
-               Balance numeric(19,4), TransactionCount integer)
-LANGUAGE sql AS $$ SELECT * FROM billing_rpt_balances(p_ClientID, p_Start, p_End, NULL) $$;
-
--- Income statement and budget comparisons by cost center: "EXEC [LoadReportingAccountBalancesByRangeCC] clientID, start, end,
--- costCenterID" (0: every cost center together).
-CREATE OR REPLACE FUNCTION LoadReportingAccountBalancesByRangeCC(p_ClientID integer, p_Start timestamp, p_End timestamp, p_CostCenterID integer)
-RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer, AccountType varchar, ParentID integer,
-               CategoryID integer, CategoryName varchar, DisplayOrder integer, Reserve boolean, CostCenterID integer, CostCenterName varchar,
-               Balance numeric(19,4), TransactionCount integer)
-LANGUAGE sql AS $$ SELECT * FROM billing_rpt_balances(p_ClientID, p_Start, p_End, NULLIF(p_CostCenterID, 0)) $$;
-
--- IncomeStatement (one cost center at a time): "EXEC [LoadReportingCCAccountBalancesByRange] clientID, start, end, costCenterID"
--- (0: the lines without a cost center).
-CREATE OR REPLACE FUNCTION LoadReportingCCAccountBalancesByRange(p_ClientID integer, p_Start timestamp, p_End timestamp, p_CostCenterID integer)
-RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer, AccountType varchar, ParentID integer,
-               CategoryID integer, CategoryName varchar, DisplayOrder integer, Reserve boolean, CostCenterID integer, CostCenterName varchar,
-               Balance numeric(19,4), TransactionCount integer)
-LANGUAGE sql AS $$ SELECT * FROM billing_rpt_balances(p_ClientID, p_Start, p_End, COALESCE(p_CostCenterID, 0)) $$;
-
 -- The client's budget of a year (its approved one first, else the latest): per account (and cost center with p_CC not
 -- null; 0 every cost center) the amount budgeted in the fiscal months from .. to (0-11).
 CREATE OR REPLACE FUNCTION billing_rpt_budget(p_ClientID integer, p_Year integer, p_FromMonth integer, p_ToMonth integer, p_CC integer)
@@ -1323,24 +1220,6 @@ LANGUAGE sql AS $$
   ORDER BY c.CategoryName, a.AccountNumber;
 $$;
 
--- Budget comparisons: "EXEC [LoadReportingAccountBudgetedByRange] clientID, year, fromMonth, toMonth".
-CREATE OR REPLACE FUNCTION LoadReportingAccountBudgetedByRange(p_ClientID integer, p_Year integer, p_FromMonth integer, p_ToMonth integer)
-RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, CategoryName varchar, CostCenterID integer,
-               BudgetedAmount numeric(19,4))
-LANGUAGE sql AS $$ SELECT * FROM billing_rpt_budget(p_ClientID, p_Year, p_FromMonth, p_ToMonth, NULL) $$;
-
--- Budget comparisons: "EXEC [LoadReportingAnnualBudget] clientID, year" -> the whole year's budget per account.
-CREATE OR REPLACE FUNCTION LoadReportingAnnualBudget(p_ClientID integer, p_Year integer)
-RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, CategoryName varchar, CostCenterID integer,
-               BudgetedAmount numeric(19,4))
-LANGUAGE sql AS $$ SELECT * FROM billing_rpt_budget(p_ClientID, p_Year, 0, 11, NULL) $$;
-
--- By cost center: "EXEC [LoadReportingAnnualBudgetCC] clientID, year, costCenterID" (0: every cost center).
-CREATE OR REPLACE FUNCTION LoadReportingAnnualBudgetCC(p_ClientID integer, p_Year integer, p_CostCenterID integer)
-RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, CategoryName varchar, CostCenterID integer,
-               BudgetedAmount numeric(19,4))
-LANGUAGE sql AS $$ SELECT * FROM billing_rpt_budget(p_ClientID, p_Year, 0, 11, COALESCE(p_CostCenterID, 0)) $$;
-
 -- Cash flow statements: an account's balance before the range, its debits and credits in it and its balance at the end
 -- (debits less credits); p_CC not null: only that cost center's lines (0: those without one).
 CREATE OR REPLACE FUNCTION billing_rpt_cashflow(p_ClientID integer, p_AccountID integer, p_Start timestamp, p_End timestamp, p_CC integer)
@@ -1357,19 +1236,6 @@ LANGUAGE sql AS $$
   WHERE a.AccountID = p_AccountID AND (COALESCE(p_ClientID, 0) = 0 OR a.ClientID = p_ClientID)
   GROUP BY a.AccountID;
 $$;
-
--- CashFlowStatement: "[GetCashFlowAccountBalances]" (@ClientID, @AccountID, @StartDate, @EndDate).
-CREATE OR REPLACE FUNCTION GetCashFlowAccountBalances(p_ClientID integer, p_AccountID integer, p_StartDate timestamp, p_EndDate timestamp)
-RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, CostCenterID integer, BeginningBalance numeric(19,4),
-               DebitAmount numeric(19,4), CreditAmount numeric(19,4), EndingBalance numeric(19,4))
-LANGUAGE sql AS $$ SELECT * FROM billing_rpt_cashflow(p_ClientID, p_AccountID, p_StartDate, p_EndDate, NULL) $$;
-
--- CashFlowStatementCC: "[GetCashFlowAccountBalancesByCC]" (@ClientID, @AccountID, @StartDate, @EndDate, @CostCenterID).
-CREATE OR REPLACE FUNCTION GetCashFlowAccountBalancesByCC(p_ClientID integer, p_AccountID integer, p_StartDate timestamp, p_EndDate timestamp,
-                                                          p_CostCenterID integer)
-RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, CostCenterID integer, BeginningBalance numeric(19,4),
-               DebitAmount numeric(19,4), CreditAmount numeric(19,4), EndingBalance numeric(19,4))
-LANGUAGE sql AS $$ SELECT * FROM billing_rpt_cashflow(p_ClientID, p_AccountID, p_StartDate, p_EndDate, COALESCE(p_CostCenterID, 0)) $$;
 
 -- Reserve statements: the client's reserve accounts with their balance at the fiscal year's start (BeginBalance), what was put
 -- in (YTDAllocation: debits) and taken out (YTDDisbursement: credits) since, and the balance at the date; p_CC as above.
@@ -1405,44 +1271,3 @@ LANGUAGE sql AS $$
   WHERE a.ClientID = p_ClientID AND COALESCE(a.Reserve, false) AND NOT COALESCE(a.IsDeleted, false)
   GROUP BY a.AccountID ORDER BY a.AccountNumber;
 $$;
-
--- ReserveStatement: "EXEC [GetReportingReserveStatementData] clientID, asOf" and "...ByPeriod clientID, start, end";
--- ReserveStatementCC: the same with the cost center last.
-CREATE OR REPLACE FUNCTION GetReportingReserveStatementData(p_ClientID integer, p_AsOf timestamp)
-RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, BeginBalance numeric(19,4), YTDAllocation numeric(19,4),
-               YTDDisbursement numeric(19,4), Balance numeric(19,4))
-LANGUAGE sql AS $$ SELECT * FROM billing_rpt_reserve(p_ClientID, p_AsOf, NULL) $$;
-
-CREATE OR REPLACE FUNCTION GetReportingReserveStatementDataCC(p_ClientID integer, p_AsOf timestamp, p_CostCenterID integer)
-RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, BeginBalance numeric(19,4), YTDAllocation numeric(19,4),
-               YTDDisbursement numeric(19,4), Balance numeric(19,4))
-LANGUAGE sql AS $$ SELECT * FROM billing_rpt_reserve(p_ClientID, p_AsOf, COALESCE(p_CostCenterID, 0)) $$;
-
-CREATE OR REPLACE FUNCTION GetReportingReserveStatementDataByPeriod(p_ClientID integer, p_Start timestamp, p_End timestamp)
-RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, PeriodAllocation numeric(19,4), PeriodDisbursement numeric(19,4))
-LANGUAGE sql AS $$ SELECT * FROM billing_rpt_reserve_period(p_ClientID, p_Start, p_End, NULL) $$;
-
-CREATE OR REPLACE FUNCTION GetReportingReserveStatementDataByPeriodCC(p_ClientID integer, p_Start timestamp, p_End timestamp, p_CostCenterID integer)
-RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, PeriodAllocation numeric(19,4), PeriodDisbursement numeric(19,4))
-LANGUAGE sql AS $$ SELECT * FROM billing_rpt_reserve_period(p_ClientID, p_Start, p_End, COALESCE(p_CostCenterID, 0)) $$;
-
--- CashStatement: "[RPT_CashStatement]" (@AccountID, @StartDate, @EndDate) -> two result sets, each handed over as a cursor: the
--- account's GL lines in the range (with the check number of the payment that made a line), and its balance before the range
--- (BeginBalance, debits less credits).
-CREATE OR REPLACE FUNCTION RPT_CashStatement(p_AccountID integer, p_StartDate timestamp, p_EndDate timestamp)
-RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
-BEGIN
-  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'rpt_cashstatement_lines') THEN EXECUTE 'CLOSE rpt_cashstatement_lines'; END IF;
-  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'rpt_cashstatement_begin') THEN EXECUTE 'CLOSE rpt_cashstatement_begin'; END IF;
-  EXECUTE format('DECLARE rpt_cashstatement_lines CURSOR WITH HOLD FOR
-    SELECT g.GLID, g.TransactionID, g.PostingDate, g.Description, g.Amount, g.Debit, COALESCE(g.Source, 0) AS Source,
-           (SELECT p.CheckNumber FROM Payments p WHERE p.GLTransactionID = g.TransactionID AND NOT COALESCE(p.IsDeleted, false) LIMIT 1) AS CheckNumber
-    FROM GeneralLedger g
-    WHERE g.AccountID = %s AND NOT COALESCE(g.IsDeleted, false) AND g.PostingDate >= %L AND g.PostingDate <= %L
-    ORDER BY g.PostingDate, g.GLID', COALESCE(p_AccountID, 0), p_StartDate, p_EndDate);
-  EXECUTE format('DECLARE rpt_cashstatement_begin CURSOR WITH HOLD FOR
-    SELECT COALESCE(sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END), 0)::numeric(19,4) AS BeginBalance
-    FROM GeneralLedger g WHERE g.AccountID = %s AND NOT COALESCE(g.IsDeleted, false) AND g.PostingDate < %L', COALESCE(p_AccountID, 0), p_StartDate);
-  RETURN NEXT 'rpt_cashstatement_lines';
-  RETURN NEXT 'rpt_cashstatement_begin';
-END $$;

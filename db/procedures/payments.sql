@@ -1554,7 +1554,7 @@ CREATE OR REPLACE FUNCTION payments_lockbox_rows(p_bankbatchid bigint, p_bankid 
 RETURNS TABLE (RecordID integer, BankBatchID integer, ParentID integer, ExternalID bigint, BankPrimaryKey varchar, BankAccountNumber varchar, BankDataSource varchar,
                BankDataType varchar, BatchID varchar, ClientID integer, ClientName varchar, UnitAccountID integer, UnitAccountNumber varchar, DisplayName varchar,
                PostingCodeID integer, ARTransactionID integer, PostingDate timestamp, ItemAmount numeric(19,4), RefNumber varchar, Description text, ExtraData text,
-               MatchType integer, Matched boolean, Posted boolean, DoNotProcess boolean, ErrorMessage text, Source integer)
+               MatchType varchar, Matched boolean, Posted boolean, DoNotProcess boolean, ErrorMessage text, Source integer)
 LANGUAGE sql AS $$
   SELECT r.RecordID, r.BankBatchID, r.ParentID, r.ExternalID, r.BankPrimaryKey, r.BankAccountNumber, r.BankDataSource, r.BankDataType, r.BatchID,
          COALESCE(r.ClientID, ua.ClientID), c.ClientName, r.UnitAccountID, ua.AccountNumber, payments_owner_name(r.UnitAccountID), r.PostingCodeID, r.ARTransactionID,
@@ -1570,14 +1570,14 @@ CREATE OR REPLACE FUNCTION LoadLockboxRecordsByBankBatchID(p_bankbatchid integer
 RETURNS TABLE (RecordID integer, BankBatchID integer, ParentID integer, ExternalID bigint, BankPrimaryKey varchar, BankAccountNumber varchar, BankDataSource varchar,
                BankDataType varchar, BatchID varchar, ClientID integer, ClientName varchar, UnitAccountID integer, UnitAccountNumber varchar, DisplayName varchar,
                PostingCodeID integer, ARTransactionID integer, PostingDate timestamp, ItemAmount numeric(19,4), RefNumber varchar, Description text, ExtraData text,
-               MatchType integer, Matched boolean, Posted boolean, DoNotProcess boolean, ErrorMessage text, Source integer)
+               MatchType varchar, Matched boolean, Posted boolean, DoNotProcess boolean, ErrorMessage text, Source integer)
 LANGUAGE sql AS $$ SELECT * FROM payments_lockbox_rows(p_bankbatchid, p_bankid) $$;
 
 CREATE OR REPLACE FUNCTION ABI_LoadLockboxRecordsByBankBatchID(p_bankbatchid bigint, p_bankid integer)
 RETURNS TABLE (RecordID integer, BankBatchID integer, ParentID integer, ExternalID bigint, BankPrimaryKey varchar, BankAccountNumber varchar, BankDataSource varchar,
                BankDataType varchar, BatchID varchar, ClientID integer, ClientName varchar, UnitAccountID integer, UnitAccountNumber varchar, DisplayName varchar,
                PostingCodeID integer, ARTransactionID integer, PostingDate timestamp, ItemAmount numeric(19,4), RefNumber varchar, Description text, ExtraData text,
-               MatchType integer, Matched boolean, Posted boolean, DoNotProcess boolean, ErrorMessage text, Source integer)
+               MatchType varchar, Matched boolean, Posted boolean, DoNotProcess boolean, ErrorMessage text, Source integer)
 LANGUAGE sql AS $$ SELECT * FROM payments_lockbox_rows(p_bankbatchid, p_bankid) $$;
 
 -- The posted records of a bank batch, by their bank's id (ExternalID) and AR transaction.
@@ -1593,7 +1593,7 @@ CREATE OR REPLACE FUNCTION LoadLockboxRecord(p_externalid bigint)
 RETURNS TABLE (RecordID integer, BankBatchID integer, ParentID integer, ExternalID bigint, BankPrimaryKey varchar, BankAccountNumber varchar, BankDataSource varchar,
                BankDataType varchar, BatchID varchar, ClientID integer, ClientName varchar, UnitAccountID integer, UnitAccountNumber varchar, DisplayName varchar,
                PostingCodeID integer, ARTransactionID integer, PostingDate timestamp, ItemAmount numeric(19,4), RefNumber varchar, Description text, ExtraData text,
-               MatchType integer, Matched boolean, Posted boolean, DoNotProcess boolean, ErrorMessage text, Source integer)
+               MatchType varchar, Matched boolean, Posted boolean, DoNotProcess boolean, ErrorMessage text, Source integer)
 LANGUAGE sql AS $$
   SELECT x.* FROM LockboxRecords r CROSS JOIN LATERAL payments_lockbox_rows(r.BankBatchID, NULL) x
   WHERE r.ExternalID = p_externalid AND x.RecordID = r.RecordID ORDER BY r.RecordID DESC LIMIT 1;
@@ -2155,20 +2155,6 @@ CREATE OR REPLACE FUNCTION GetLockboxExtraData(p_accountnumber varchar, p_usepri
 RETURNS TABLE (UnitAccountID integer, Description varchar, PostingCodeID integer, GroupID integer, ClientID integer, ClientName varchar, TAcctID integer, DisplayName varchar)
 LANGUAGE sql AS $$
   SELECT * FROM LoadPostingInfoByAcctNumAndLockboxCode(p_accountnumber, p_lockboxcode, COALESCE(p_useprior, 0) <> 0);
-$$;
-
--- 070 OutputQueuedCoupons: the clients that output coupons, with their coupon settings and
--- statement late-fee settings.
-CREATE OR REPLACE FUNCTION GetCouponEligibleClients(p_userid integer)
-RETURNS TABLE (ClientID integer, ClientName varchar, ClientCouponTypeID integer, ClientCouponCode varchar, ClientVendorCode varchar, ClientCouponMailCode integer,
-               BACClientCode varchar, BACClientSuffix varchar, BACIncludeTransAccount boolean, Message1 varchar, Message2 varchar, StatementDay integer,
-               StatementLateDays integer, StatementLateFee numeric(19,4), StatementLateFeeType integer, StatementLateFeePercentage numeric(19,4))
-LANGUAGE sql AS $$
-  SELECT c.ClientID, c.ClientName, s.ClientCouponTypeID, s.ClientCouponCode, s.ClientVendorCode, s.ClientCouponMailCode, s.BACClientCode, s.BACClientSuffix,
-         COALESCE(s.BACIncludeTransAccount, false), s.Message1, s.Message2, c.StatementDay, c.StatementLateDays, c.StatementLateFee, c.StatementLateFeeType,
-         c.StatementLateFeePercentage
-  FROM Clients c JOIN ClientCouponSettings s ON s.ClientID = c.ClientID AND NOT COALESCE(s.IsDeleted, false)
-  WHERE NOT c.IsDeleted AND COALESCE(s.ClientCouponTypeID, 0) <> 0 ORDER BY c.ClientName;
 $$;
 
 -- frmDelinquencyViewer / frmTransactionAccount: a client's posting codes linked to delinquency

@@ -208,45 +208,6 @@ LANGUAGE sql STABLE AS $$
   LEFT JOIN Employees m ON m.EmployeeID = c.ManagerID
 $$;
 
--- Functions.GetEmailParameters: "EXEC GetLetterEmailParameters <RecipientType>, <RecipientID>, <ClientID>, <GroupID>".
-CREATE OR REPLACE FUNCTION GetLetterEmailParameters(RecipientType integer, RecipientID integer, ClientID integer, GroupID integer)
-RETURNS TABLE (RecipientEmail varchar, RecipientName varchar, ClientName varchar, ManagerName varchar, ManagerEmail varchar)
-LANGUAGE sql STABLE AS $$ SELECT * FROM rprt_letter_email_parameters($1, $2, $3, $4) $$;
-
--- Functions.GetDelinquencyEmailParameters: the same for a delinquency letter.
-CREATE OR REPLACE FUNCTION GetDelinquencyLetterEmailParameters(RecipientType integer, RecipientID integer, ClientID integer, GroupID integer)
-RETURNS TABLE (RecipientEmail varchar, RecipientName varchar, ClientName varchar, ManagerName varchar, ManagerEmail varchar)
-LANGUAGE sql STABLE AS $$ SELECT * FROM rprt_letter_email_parameters($1, $2, $3, $4) $$;
-
--- Coupons and statements: "EXEC [LoadDefaultAutomationBankAccount] <ClientID>" -> the bank of the
--- association's automation (ACH) bank account, else its first operating account, with the association's
--- legal name and statement settings (Bank(row), CouponSettingID, LegalName, ClientStatementNote, ...).
-CREATE OR REPLACE FUNCTION LoadDefaultAutomationBankAccount(ClientID integer)
-RETURNS TABLE (BankID integer, Name varchar, Branch varchar, BranchIdentifier varchar, Office varchar, Contact varchar, Address1 varchar,
-  Address2 varchar, City varchar, State varchar, Zip varchar, Country varchar, Phone varchar, Fax varchar, Mobile varchar,
-  RoutingNumber varchar, DepositRoutingNumber varchar, AltDestinationRoutingNumber varchar, Fractional varchar, RemitAddress1 varchar,
-  RemitAddress2 varchar, RemitCity varchar, RemitState varchar, RemitZip varchar, RemitCountry varchar, BankFormatID integer,
-  ACHCompanyIDType integer, BulkSettingID integer, CouponSettingID integer, CustomFileID integer, LockboxType integer, ScanLineType integer,
-  PPOutputType integer, MgmtCoID varchar, CABMOHUname varchar, CABMOHPword varchar, RemoveTAcctExtension boolean, UnbalancedACH boolean,
-  UseAdvancedIntegration boolean, UseCheckaltIntegration boolean, AccountID integer, AccountNumber varchar, BankAccountNumber varchar,
-  LegalName varchar, ClientStatementNote text, UseDefaultStatementSettings boolean, ZeroBalanceStatements boolean)
-LANGUAGE sql STABLE AS $$
-  SELECT b.BankID, b.Name::varchar, b.Branch::varchar, b.BranchIdentifier::varchar, b.Office::varchar, b.Contact::varchar, b.Address1::varchar,
-    b.Address2::varchar, b.City::varchar, b.State::varchar, b.Zip::varchar, b.Country::varchar, b.Phone::varchar, b.Fax::varchar, b.Mobile::varchar,
-    b.RoutingNumber::varchar, b.DepositRoutingNumber::varchar, b.AltDestinationRoutingNumber::varchar, b.Fractional::varchar, b.RemitAddress1::varchar,
-    b.RemitAddress2::varchar, b.RemitCity::varchar, b.RemitState::varchar, b.RemitZip::varchar, b.RemitCountry::varchar, b.BankFormatID,
-    b.ACHCompanyIDType, b.BulkSettingID, b.CouponSettingID, b.CustomFileID, b.LockboxType, b.ScanLineType,
-    b.PPOutputType, b.MgmtCoID::varchar, b.CABMOHUname::varchar, b.CABMOHPword::varchar, b.RemoveTAcctExtension, b.UnbalancedACH,
-    b.UseAdvancedIntegration, b.UseCheckaltIntegration, a.AccountID, a.AccountNumber::varchar, a.BankAccountNumber::varchar,
-    COALESCE(NULLIF(c.LegalName, ''), c.ClientName)::varchar, c.StatementNote::text, COALESCE(c.UseDefaultStatementSettings, true),
-    COALESCE(c.ZeroBalanceStatements, false)
-  FROM Accounts a JOIN Banks b ON b.BankID = a.BankID AND NOT COALESCE(b.IsDeleted, false)
-  JOIN Clients c ON c.ClientID = a.ClientID
-  WHERE a.ClientID = $1 AND COALESCE(a.BankID, 0) > 0 AND NOT a.IsDeleted AND NOT COALESCE(a.Inactive, false)
-  ORDER BY COALESCE(a.ACHAccount, false) DESC, COALESCE(a.Reserve, false), a.AccountNumber
-  LIMIT 1
-$$;
-
 -- PrintEngine: "EXEC GetTotalAmountDue <UnitAccountID>" -> the account's balance (scalar).
 CREATE OR REPLACE FUNCTION GetTotalAmountDue(UnitAccountID integer)
 RETURNS TABLE (TotalAmountDue numeric) LANGUAGE sql STABLE AS $$ SELECT ua_balance($1) $$;
@@ -364,14 +325,6 @@ LANGUAGE sql STABLE AS $$
   SELECT r.ReportID, r.ReportType, COALESCE(r.HasSuccess, false), COALESCE(r.HasFailure, false), r.HTML, ''::text, r.JsonSuccessful,
     r.JsonFailure, r.AlertID, r.Subject, r.CampaignID, COALESCE(r.CampaignIdInHeader, false), r.DateCreated
   FROM EmailReports r WHERE r.ReportType = $1 AND NOT r.IsDeleted ORDER BY r.DateCreated DESC, r.ReportID DESC
-$$;
-
--- frmSelectAddressLabelOptions: "EXEC LoadClientContactGroups <ClientID>, <DivisionID>" -> the contact
--- groups of the association and the shared ones (ClientID 0).
-CREATE OR REPLACE FUNCTION LoadClientContactGroups(ClientID integer, DivisionID integer)
-RETURNS TABLE (GroupID integer, GroupName varchar, ClientID integer) LANGUAGE sql STABLE AS $$
-  SELECT g.GroupID, g.GroupName::varchar, g.ClientID FROM ContactGroups g
-  WHERE NOT g.IsDeleted AND (g.ClientID = $1 OR COALESCE(g.ClientID, 0) = 0) ORDER BY g.GroupName
 $$;
 
 -- frmSelectAccountNotesReportOptions: "[RPRT_LoadAccountNotesForReport]" (UnitAccountID, UnitID, and which
@@ -786,19 +739,6 @@ LANGUAGE sql STABLE AS $$
   ORDER BY d.UploadDate, d.DocumentID
 $$;
 
--- PrintEngine.LoadTemplate: "EXEC LoadTemplate <TemplateID>" -> the template (Template(row)).
-CREATE OR REPLACE FUNCTION LoadTemplate(TemplateID integer)
-RETURNS TABLE (TemplateID integer, Name varchar, Type integer, Filename text, Version timestamp, UseAsStage boolean, DefaultFollowUpDays integer,
-  DefaultAssessFine boolean, DefaultFineAmount numeric, AssignType integer, IsRTF boolean, Usage integer, InMailMatrix boolean, ClientID integer,
-  DateCreated timestamp, CreatedBy integer, LastModified timestamp, ModifiedBy integer, FileExists boolean)
-LANGUAGE sql STABLE AS $$
-  SELECT t.TemplateID, t.Name::varchar, t.Type, t.FileName::text, t.Version, COALESCE(t.UseAsStage, false), COALESCE(t.DefaultFollowUpDays, 0),
-    COALESCE(t.DefaultAssessFine, false), COALESCE(t.DefaultFineAmount, 0), COALESCE(t.AssignType, 0), COALESCE(t.IsRTF, false),
-    COALESCE(t.Usage, t.UsageType, 0), COALESCE(t.InMailMatrix, false), t.ClientID, t.DateCreated, t.CreatedBy, t.LastModified, t.ModifiedBy,
-    t.DocBLOB IS NOT NULL
-  FROM Templates t WHERE t.TemplateID = $1 AND NOT t.IsDeleted
-$$;
-
 -- The print engine's field code catalog: "EXEC LoadAllFieldCodes" -> every field code (FieldCode(row)).
 CREATE OR REPLACE FUNCTION LoadAllFieldCodes()
 RETURNS TABLE (ID integer, Code varchar, Label varchar, Description text, Violation boolean, WorkOrder boolean, Delinquency boolean,
@@ -811,14 +751,6 @@ LANGUAGE sql STABLE AS $$
   FROM FieldCodes f WHERE NOT f.IsDeleted ORDER BY f.Code
 $$;
 
--- frmLayoutObjectEditor: "EXEC LoadFieldCodes 2" -> the field codes of that kind (FieldCodeType), by code.
-CREATE OR REPLACE FUNCTION LoadFieldCodes(FieldCodeType integer)
-RETURNS TABLE (ID integer, Code varchar, Label varchar, Description text, FieldCodeType integer)
-LANGUAGE sql STABLE AS $$
-  SELECT f.FieldCodeID, f.Code::varchar, f.Label::varchar, f.Description, f.FieldCodeType
-  FROM FieldCodes f WHERE NOT f.IsDeleted AND COALESCE(f.FieldCodeType, 0) = $1 ORDER BY f.Code
-$$;
-
 -- The print engine's custom field codes: "EXEC LoadCFTypes" -> every custom field type (CFType(row)).
 CREATE OR REPLACE FUNCTION LoadCFTypes()
 RETURNS TABLE (CFTypeID integer, CFDisplayName text, CFTemplateCode varchar, CFDataType integer, CFLinkID integer, CFSearchTypeID integer,
@@ -828,6 +760,9 @@ LANGUAGE sql STABLE AS $$
     t.CFTargetRefTypeID, t.FSI::boolean
   FROM CFTypes t LEFT JOIN CFSearchTypes s ON s.ID = t.CFSearchTypeID
   WHERE NOT t.IsDeleted ORDER BY t.CFDisplayName, t.ID
+$$;
+
+-- ---------------------------------------------------------------------------------------------
 -- Financial reports of 089_Reports (AR aging, general ledger, budgets, bank and check registers,
 -- AP distribution). Flags sent as 1/0 in EXEC texts are integer parameters.
 
@@ -1781,12 +1716,6 @@ LANGUAGE sql STABLE AS $$
   ORDER BY l.ChangeDate, l.ID;
 $$;
 
--- ArchitecturalItem, ArchitecturalReport: the actions taken on an architectural request's steps.
-CREATE OR REPLACE FUNCTION LoadArchitecturalStepActions(p_architecturalid integer)
-RETURNS SETOF ArcStepActions LANGUAGE sql STABLE AS $$
-  SELECT * FROM ArcStepActions s WHERE s.ArcItemID = p_architecturalid AND NOT s.IsDeleted ORDER BY s.ActionDate, s.ID
-$$;
-
 -- The 1099 reports: the vendors' 1099 balance forwards in a period, and the checks paid to 1099
 -- vendors in it (with the association that paid them).
 CREATE OR REPLACE FUNCTION GetVendor1099AllBalanceForwardDetailData(p_periodend timestamp, p_periodstart timestamp)
@@ -1815,6 +1744,7 @@ LANGUAGE sql STABLE AS $$
     AND p.PaymentDate BETWEEN COALESCE(p_periodstart, '-infinity') AND COALESCE(p_periodend, 'infinity')
   ORDER BY v.CompanyName, c.ClientName, p.PaymentDate;
 $$;
+
 -- ===== The report runner (089_Reports): user report definitions =====
 
 -- Globals.LoadReportListShallow: "EXEC [LoadUserReportDefinitionsShort]" -> the definitions not deleted

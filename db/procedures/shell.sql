@@ -960,15 +960,6 @@ $$;
 
 -- ===== Demo data, field codes =====
 
--- frmEditDemoData / frmLayoutObjectEditor / frmTemplatesCE: "EXEC LoadFieldCodes <Type>" -> the field codes of one use
--- (0 violation, 1 work order, 2 delinquency, 3 miscellaneous, 4 architectural), all of them for -1.
-CREATE OR REPLACE FUNCTION LoadFieldCodes(Type integer) RETURNS SETOF FieldCodes
-LANGUAGE sql STABLE AS $$
-  SELECT * FROM FieldCodes f WHERE NOT f.IsDeleted AND CASE $1 WHEN 0 THEN f.Violation WHEN 1 THEN f.WorkOrder WHEN 2 THEN f.Delinquency
-    WHEN 3 THEN f.Miscellaneous WHEN 4 THEN f.Architectural ELSE true END
-  ORDER BY f.Code
-$$;
-
 -- frmEditDemoData: "EXEC UpdateFieldCode <DemoData>, <ID>" keeps the code's new demo value.
 CREATE OR REPLACE FUNCTION UpdateFieldCode(DemoData text, ID integer) RETURNS void
 LANGUAGE sql AS $$
@@ -1187,13 +1178,6 @@ LANGUAGE sql AS $$
   INSERT INTO CustomNotes (Type, CustomNote) VALUES ($1, $2) ON CONFLICT (Type) DO UPDATE SET CustomNote = EXCLUDED.CustomNote
 $$;
 
--- The program's contact and client contact groups: "EXEC LoadClientContactGroups <ClientID>, <DivisionID>" -> the client's groups and
--- the company's own (ClientID 0), GroupID, GroupName ...
-CREATE OR REPLACE FUNCTION LoadClientContactGroups(ClientID integer, DivisionID integer) RETURNS SETOF ContactGroups
-LANGUAGE sql STABLE AS $$
-  SELECT * FROM ContactGroups g WHERE NOT g.IsDeleted AND (g.ClientID = $1 OR COALESCE(g.ClientID, 0) = 0) ORDER BY g.GroupName
-$$;
-
 -- ===== Web site logins of homeowner contacts =====
 
 -- The user name a contact's person (1 or 2) gets: first initial and last name, lower case, made unique among the logins with a number.
@@ -1231,22 +1215,6 @@ LANGUAGE sql VOLATILE AS $$
                 WHERE l.ContactID = c.ContactID AND a.ClientID = $1 AND NOT l.IsDeleted AND NOT a.IsDeleted)
   ORDER BY c.ContactID
 $$;
-
--- frmCaliberWebClient / frmCaliberWebSettings / ucDXContact: SetContactLogin @ContactID, @Username, @Password (encrypted) gives the contact's
--- first person its web site login (or changes it) -> LoginID.
-CREATE OR REPLACE FUNCTION SetContactLogin(ContactID integer, Username varchar, Password varchar) RETURNS TABLE (LoginID integer)
-LANGUAGE plpgsql AS $$
-DECLARE id integer;
-BEGIN
-  SELECT l.LoginID INTO id FROM Contacts c JOIN Logins l ON l.LoginID = c.LoginID1 AND NOT l.IsDeleted WHERE c.ContactID = $1;
-  IF id IS NULL THEN
-    INSERT INTO Logins (Username, Password, UserType, RefID) VALUES ($2, $3, 24, $1) RETURNING Logins.LoginID INTO id;
-  ELSE
-    UPDATE Logins l SET Username = $2, Password = $3 WHERE l.LoginID = id;
-  END IF;
-  UPDATE Contacts c SET LoginID1 = id, LastModified = LOCALTIMESTAMP WHERE c.ContactID = $1;
-  RETURN QUERY SELECT id;
-END $$;
 
 -- frmCaliberWebClient / frmCaliberWebSettings (overwrite passwords): "EXEC DIAG_GetAllLoginsForClientID <ClientID>" -> the web site logins
 -- of the client's homeowner contacts, each with a new password (plain): LoginID, Username, Password.
@@ -1419,13 +1387,6 @@ LANGUAGE sql STABLE AS $$
   SELECT * FROM Materials m WHERE NOT COALESCE(m.IsDeleted, false) ORDER BY m.PartNumber, m.MaterialID
 $$;
 
--- Vendor.LoadVendorContacts / frmMaintenanceCompany: "EXEC LoadVendorContacts <VendorID>" -> the vendor's contacts (VendorContact(row)),
--- the primary one first.
-CREATE OR REPLACE FUNCTION LoadVendorContacts(VendorID integer) RETURNS SETOF VendorContacts
-LANGUAGE sql STABLE AS $$
-  SELECT * FROM VendorContacts c WHERE c.VendorID = $1 AND NOT COALESCE(c.IsDeleted, false) ORDER BY c.IsPrimary DESC, c.Name, c.VContactID
-$$;
-
 -- frmMaintenanceCompany: "EXEC LoadVendorContactsForMaintenanceCompany <VendorID>" -> the vendor's contacts that work for the maintenance
 -- company (MaintenanceCompany set), with their hourly rates.
 CREATE OR REPLACE FUNCTION LoadVendorContactsForMaintenanceCompany(VendorID integer) RETURNS SETOF VendorContacts
@@ -1438,22 +1399,6 @@ $$;
 CREATE OR REPLACE FUNCTION LoadVendorsForMaintenanceCompany() RETURNS SETOF Vendors
 LANGUAGE sql STABLE AS $$
   SELECT * FROM Vendors v WHERE COALESCE(v.MaintenanceCompany, false) AND NOT v.IsDeleted ORDER BY v.CompanyName, v.Location
-$$;
-
--- frmVendors (the dashboards' vendor list) / frmMaintenanceCompany / frmVendorCredits: "EXEC LoadVendorsShort <Level>, <RefID>" -> the
--- vendors of the company (-1), of a division (0) or of an association (1) they are assigned to: VendorID, CompanyName, DBA, Location,
--- PrimaryContactName, Phone.
-CREATE OR REPLACE FUNCTION LoadVendorsShort(Level integer, RefID integer)
-RETURNS TABLE (VendorID integer, CompanyName varchar, DBA varchar, Location varchar, PrimaryContactName varchar, Phone varchar, Email varchar,
-  VendorCode varchar, IsActive boolean)
-LANGUAGE sql STABLE AS $$
-  SELECT v.VendorID, v.CompanyName::varchar, v.DBA::varchar, v.Location::varchar, v.PrimaryContactName::varchar, v.Phone::varchar, v.Email::varchar,
-    v.VendorCode::varchar, v.IsActive
-  FROM Vendors v
-  WHERE NOT v.IsDeleted
-    AND ($1 NOT IN (0, 1) OR EXISTS (SELECT 1 FROM VendorAssignments a WHERE a.VendorID = v.VendorID AND a.RefType = $1 AND a.RefID = $2
-                                      AND NOT COALESCE(a.DoNotAllow, false)))
-  ORDER BY COALESCE(NULLIF(v.DBA, ''), v.CompanyName), v.Location
 $$;
 
 -- ===== Alerts on the main window (ucAdmin) =====
@@ -1488,37 +1433,7 @@ LANGUAGE sql STABLE AS $$
                    WHERE i.InvoiceID = $1 AND NOT i.IsDeleted), 0)
 $$;
 
--- ucAdmin (a violation alert), frmUnitList, frmDXPlatMap, frmChangeOwnerWizard: "EXEC LoadViolation <ViolationID>" -> the violation's row
--- (Violation(row) reads the columns it finds).
-CREATE OR REPLACE FUNCTION LoadViolation(ViolationID integer) RETURNS SETOF Violations
-LANGUAGE sql STABLE AS $$
-  SELECT * FROM Violations v WHERE v.ViolationID = $1 AND NOT v.IsDeleted
-$$;
-
 -- ===== Lockbox imports (frmMain, ucAdmin's auto lockbox alerts) =====
-
--- frmMain (AR > Lockbox menu) / AutomatedBankingIntegration: "EXEC LoadLockboxImports <ImportTypeEnum>" -> the import definitions of that
--- type with the bank each is linked to: ImportDefinitionID, DefinitionName, BankID ...
-CREATE OR REPLACE FUNCTION LoadLockboxImports(ImportTypeEnum integer)
-RETURNS TABLE (ImportDefinitionID integer, DefinitionName varchar, ImportTypeEnum integer, LockboxTAccountID integer, LockboxPostingCodeID integer,
-  BankID integer)
-LANGUAGE sql STABLE AS $$
-  SELECT d.ImportDefinitionID, d.DefinitionName::varchar, d.ImportTypeEnum, d.LockboxTAccountID, d.LockboxPostingCodeID,
-    (SELECT l.BankID FROM ImportLinkToBank l WHERE l.ImportDefID = d.ImportDefinitionID ORDER BY l.LinkID LIMIT 1)
-  FROM ImportDefinitions d WHERE NOT d.IsDeleted AND d.ImportTypeEnum = $1 ORDER BY d.ImportDefinitionID
-$$;
-
--- frmMain: "EXEC CheckForUsedLockboxFile <FileName>" -> how many times that file was imported before.
-CREATE OR REPLACE FUNCTION CheckForUsedLockboxFile(FileName varchar) RETURNS TABLE (UsedCount integer)
-LANGUAGE sql STABLE AS $$
-  SELECT count(*)::integer FROM UsedLockboxFiles f WHERE lower(f.FileName) = lower($1)
-$$;
-
--- frmMain / ucAdmin / AutomatedBankingIntegration: "EXEC WriteUsedLockboxFile <FileName>, <UserID>" records the import of the file -> its id.
-CREATE OR REPLACE FUNCTION WriteUsedLockboxFile(FileName varchar, UserID integer) RETURNS TABLE (LockboxFileID integer)
-LANGUAGE sql AS $$
-  INSERT INTO UsedLockboxFiles (FileName, CreatedBy) VALUES ($1, $2) RETURNING UsedLockboxFiles.LockboxFileID
-$$;
 
 -- frmMain: "EXEC ThisBankIsUsingTheAutoLockboxScheduledTaskFeature <BankID>" -> whether the bank's lockbox comes in by the automated
 -- banking integration.
@@ -1537,15 +1452,6 @@ LANGUAGE sql AS $$
   VALUES ($1, $2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, $14, $15, $16)
 $$;
 
--- frmMain / ucAdmin / AutomatedBankingIntegration: [SaveLockboxReport] @PostingDate, @BankID, @TransCount, @LockboxFileID, @UserID,
--- @NewID out: the report of a posted lockbox file.
-CREATE OR REPLACE FUNCTION SaveLockboxReport(PostingDate timestamp, BankID integer, TransCount integer, LockboxFileID integer, UserID integer,
-  OUT NewID integer)
-LANGUAGE sql AS $$
-  INSERT INTO LockboxReports (PostingDate, BankID, TransCount, LockboxFileID, CreatedBy, DateCreated) VALUES ($1, $2, $3, $4, $5, LOCALTIMESTAMP)
-  RETURNING LockboxReports.ReportID
-$$;
-
 -- ucAdmin (auto lockbox alert, "do not process"): "EXEC AutoLockboxDoNotProcessRecord <RecordID>, <BankBatchID>, <UserID>".
 CREATE OR REPLACE FUNCTION AutoLockboxDoNotProcessRecord(RecordID integer, BankBatchID integer, UserID integer) RETURNS void
 LANGUAGE sql AS $$
@@ -1556,41 +1462,6 @@ $$;
 CREATE OR REPLACE FUNCTION AutoLockboxRecordProcessed(RecordID integer, BankBatchID integer, UserID integer) RETURNS void
 LANGUAGE sql AS $$
   UPDATE LockboxRecords r SET Posted = true, Matched = true, ErrorMessage = NULL, BankBatchID = COALESCE(NULLIF($2, 0), r.BankBatchID) WHERE r.RecordID = $1
-$$;
-
--- ucAdmin / AutomatedBankingIntegration: "EXEC FixLockboxRecordARTransactionMisMatches" links each lockbox record to the payment posted
--- from it (ARTransactions.LockboxRecordID) where the record names another or none.
-CREATE OR REPLACE FUNCTION FixLockboxRecordARTransactionMisMatches() RETURNS void
-LANGUAGE sql AS $$
-  UPDATE LockboxRecords r SET ARTransactionID = t.ARTransactionID, Posted = true
-  FROM ARTransactions t WHERE t.LockboxRecordID = r.RecordID AND NOT t.IsDeleted AND COALESCE(r.ARTransactionID, 0) <> t.ARTransactionID
-$$;
-
--- ucAdmin / AutomatedBankingIntegration: "EXEC AUTO_LockboxAlreadyPosted <BankDataType>, <LockboxID>, <BankAccountNumber>" -> whether a
--- lockbox record of that bank item was posted already.
-CREATE OR REPLACE FUNCTION AUTO_LockboxAlreadyPosted(BankDataType integer, LockboxID bigint, BankAccountNumber bigint) RETURNS TABLE (AlreadyPosted boolean)
-LANGUAGE sql STABLE AS $$
-  SELECT EXISTS (SELECT 1 FROM LockboxRecords r WHERE r.BankDataType = $1 AND r.BankPrimaryKey = $2 AND r.BankAccountNumber = $3
-                 AND COALESCE(r.Posted, false) AND NOT COALESCE(r.IsDeleted, false))
-$$;
-
--- ucAdmin / AutomatedBankingIntegration: "EXEC GetLockboxExtraData <AccountNumber>, <UsePriorAccountNumbers 1|0>, <AssociationID>" -> the
--- homeowner account a lockbox payment is for, with its owner, association and the association's lockbox posting code: UnitAccountID,
--- DisplayName, Description, PostingCodeID, GroupID, ClientID, ClientName, TAcctID, BankAccountNumber.
-CREATE OR REPLACE FUNCTION GetLockboxExtraData(AccountNumber varchar, UsePriorAccountNumbers integer, AssociationID varchar)
-RETURNS TABLE (UnitAccountID integer, DisplayName varchar, Description varchar, PostingCodeID integer, GroupID integer, ClientID integer,
-  ClientName varchar, TAcctID integer, BankAccountNumber varchar)
-LANGUAGE sql STABLE AS $$
-  SELECT a.UnitAccountID,
-    (SELECT COALESCE(ct.DisplayName, trim(COALESCE(ct.FirstName, '') || ' ' || COALESCE(ct.LastName, ''))) FROM LinkContactToUnitAccount l
-     JOIN Contacts ct ON ct.ContactID = l.ContactID WHERE l.UnitAccountID = a.UnitAccountID AND NOT l.IsDeleted ORDER BY l.IsPrimary DESC, ct.ContactID LIMIT 1)::varchar,
-    'Lockbox Payment'::varchar, pc.PostingCodeID, a.GroupID, c.ClientID, c.ClientName::varchar, pc.TAcctID, NULL::varchar
-  FROM UnitAccounts a JOIN Clients c ON c.ClientID = a.ClientID
-  LEFT JOIN LATERAL (SELECT p.PostingCodeID, p.TAcctID FROM PostingCodes p WHERE p.ClientID = c.ClientID AND p.LockboxFlag AND NOT p.IsDeleted
-                     ORDER BY p.Precedence, p.PostingCodeID LIMIT 1) pc ON true
-  WHERE NOT a.IsDeleted AND (a.AccountNumber = $1 OR (COALESCE($2, 0) <> 0 AND a.PriorAccountNumber = $1))
-    AND (COALESCE($3, '') = '' OR c.ClientCode = $3 OR c.ClientID::text = $3)
-  ORDER BY a.IsCurrent DESC, a.UnitAccountID DESC
 $$;
 
 -- ===== The data layer's own calls (CaliberData.Data) =====
@@ -1629,13 +1500,6 @@ END $$;
 
 -- ===== Templates, documents, general ledger, errors =====
 
--- Functions.LoadTemplate / DataCore.Core / the printing engine / template editors: "EXEC LoadTemplate <TemplateID>" -> the template's row
--- (Template(row)).
-CREATE OR REPLACE FUNCTION LoadTemplate(TemplateID integer) RETURNS SETOF Templates
-LANGUAGE sql STABLE AS $$
-  SELECT * FROM Templates t WHERE t.TemplateID = $1
-$$;
-
 -- CommonClasses.Document.Save: SaveDocumentWithDocBlobID @DocumentID .. @UserID, @DocBlobID, @NewID out adds or changes a document. A new
 -- document keeps its bytes in its own row (DocBlobID its own id) unless it names the row that holds them, whose bytes it then shares.
 CREATE OR REPLACE FUNCTION SaveDocumentWithDocBlobID(DocumentID integer, ItemID integer, ItemType integer, DocTitle varchar, UniqueName varchar,
@@ -1666,14 +1530,6 @@ LANGUAGE sql AS $$
     PostingDate, Source, CreatedBy, DateCreated, IsDeleted)
   VALUES ($1, $2, $3, $4, $5, $6, $7, $8, COALESCE($9, false), $10, $11, $12, $13, LOCALTIMESTAMP, false)
   RETURNING GeneralLedger.GLID
-$$;
-
--- ErrorReporting.PrintErrors / CaliberPrinting: [CreatePrintErrorLog] @RefType, @RefID, @ErrorType, @ErrorMessage, @StackTrace, @UserID,
--- @MachineName, @MachineUser records a print job's error.
-CREATE OR REPLACE FUNCTION CreatePrintErrorLog(RefType integer, RefID integer, ErrorType integer, ErrorMessage text, StackTrace text, UserID integer,
-  MachineName varchar, MachineUser varchar) RETURNS void
-LANGUAGE sql AS $$
-  INSERT INTO PrintErrorLog (RefType, RefID, ErrorType, ErrorMessage, StackTrace, UserID, MachineName, MachineUser) VALUES ($1, $2, $3, $4, $5, $6, $7, $8)
 $$;
 
 -- frmManagementCompanySettings (auto fines turned on): "EXEC SetAllOpenViolationsToAllowAutoFines" lets the violations still open (open,
@@ -1709,15 +1565,6 @@ LANGUAGE sql STABLE AS $$
   SELECT * FROM Banks b WHERE NOT b.IsDeleted AND NOT COALESCE(b.NoPositivePay, false) AND COALESCE(b.PPOutputType, 0) > 0 ORDER BY b.Name, b.Branch
 $$;
 
--- frmMain / frmChangeOwnerWizard / the unit import: "EXEC GenerateNewAccountNumber <UnitID>, <OldAccountNumber>" -> the next account number
--- of the home's association ("number|read only" where the association numbers its accounts itself).
-CREATE OR REPLACE FUNCTION GenerateNewAccountNumber(UnitID integer, OldAccountNumber varchar) RETURNS TABLE (AccountNumber varchar)
-LANGUAGE sql STABLE AS $$
-  SELECT (n.AccountNumber || '|' || CASE WHEN COALESCE(c.AccountNumbersRun, false) THEN '1' ELSE '0' END)::varchar
-  FROM Units u JOIN Clients c ON c.ClientID = u.ClientID, GetNextAvailableAccountNumber(u.ClientID, u.GroupID, u.UnitID) n
-  WHERE u.UnitID = $1
-$$;
-
 -- ===== Report category order, pictures, plat shapes =====
 
 -- frmCategoryOrder: "EXEC LoadClientAccountCategories <ClientID>" -> the account categories the association's accounts use (its own and the
@@ -1735,14 +1582,6 @@ CREATE OR REPLACE FUNCTION SaveReportCategoryOrder(AcctCategoryID integer, Clien
 LANGUAGE sql AS $$
   INSERT INTO ClientAccountCategoryReportOrder (ClientID, AcctCategoryID, ReportDisplayOrder) VALUES ($2, $1, $3)
   ON CONFLICT (ClientID, AcctCategoryID) DO UPDATE SET ReportDisplayOrder = EXCLUDED.ReportDisplayOrder
-$$;
-
--- frmUnitDetailsNew / Functions: "EXEC LoadPicsAndRecs <PicRecType>, <RefType>, <RefID>, <NewestFirst 1|0>" -> the object's pictures
--- (0) or recordings (1) (PicRec(row)), in their order or the newest first.
-CREATE OR REPLACE FUNCTION LoadPicsAndRecs(PicRecType integer, RefType integer, RefID integer, NewestFirst integer) RETURNS SETOF PicRecs
-LANGUAGE sql STABLE AS $$
-  SELECT * FROM PicRecs p WHERE p.PicRecType = $1 AND p.RefType = $2 AND p.RefID = $3 AND NOT p.IsDeleted
-  ORDER BY CASE WHEN COALESCE($4, 0) <> 0 THEN -p.PicRecID ELSE p.DisplayOrder END, p.PicRecID
 $$;
 
 -- Functions.GetPolyDataFromID: "EXEC LoadPolyDataForID <ItemType>, <RefID>" -> the shape the object has on its group's plat map (a scalar).
@@ -1903,24 +1742,6 @@ END $$;
 
 -- ===== Delinquency stage order, interest runs =====
 
--- frmMain (delinquency run, super advance) / frmConfigDelinquencyStageOrder: "EXEC [LoadDelinquencyStagesForProcessOrder]" -> every
--- process's stages in the company's order: StageID, ProcessID, ProcessName, StageName, StageCode ...
-CREATE OR REPLACE FUNCTION LoadDelinquencyStagesForProcessOrder()
-RETURNS TABLE (StageID integer, ProcessID integer, ProcessName varchar, StageName varchar, StageCode varchar, DisplayOrder integer, MasterDisplayOrder integer)
-LANGUAGE sql STABLE AS $$
-  SELECT s.StageID, s.ProcessID, p.ProcessName::varchar, s.StageName::varchar, s.StageCode::varchar, s.DisplayOrder, s.MasterDisplayOrder
-  FROM DelinquencyStages s JOIN DelinquencyProcesses p ON p.ProcessID = s.ProcessID AND NOT p.IsDeleted
-  WHERE NOT COALESCE(s.IsDeleted, false)
-  ORDER BY COALESCE(s.MasterDisplayOrder, 2147483647), p.ProcessOrder, p.ProcessName, s.DisplayOrder, s.StageID
-$$;
-
--- frmMain (AR > Run Interest) / frmConfigureRunInterestProcesses / frmConfigureInterestProcess: "EXEC LoadRunInterestProcesses" -> the
--- global interest run processes: RunProcessID, ProcessName, Description, LastRun.
-CREATE OR REPLACE FUNCTION LoadRunInterestProcesses() RETURNS SETOF InterestRunProcesses
-LANGUAGE sql STABLE AS $$
-  SELECT * FROM InterestRunProcesses r WHERE NOT r.IsDeleted ORDER BY r.ProcessName, r.RunProcessID
-$$;
-
 -- frmMain: "EXEC LoadClientIDsLinkedToInterestRunProcessID <RunProcessID>" -> the associations whose interest processes the run includes.
 CREATE OR REPLACE FUNCTION LoadClientIDsLinkedToInterestRunProcessID(RunProcessID integer) RETURNS TABLE (ClientID integer)
 LANGUAGE sql STABLE AS $$
@@ -1991,21 +1812,6 @@ $$;
 
 -- ===== ACH files (frmMain, frmBankManagement) =====
 
--- frmBankManagement / frmMain (AR > ACH file): "EXEC GetACHClientsPerBank <BankID>" -> the associations with homeowner ACH plans drafted
--- through the bank, once for the plans set up in the program and once for those from the web site (FromWeb): ClientID, ClientName, EIN,
--- ACHCount, BankAccountNumber (the association's ACH account), Active, IsTrainingClient.
-CREATE OR REPLACE FUNCTION GetACHClientsPerBank(BankID integer)
-RETURNS TABLE (ClientID integer, ClientName varchar, EIN varchar, FromWeb boolean, ACHCount integer, BankAccountNumber varchar, Active boolean,
-  IsTrainingClient boolean)
-LANGUAGE sql STABLE AS $$
-  SELECT p.ClientID, p.ClientName, p.EIN, COALESCE(p.FromWeb, false), count(*)::integer,
-    (SELECT a.BankAccountNumber FROM Accounts a WHERE a.ClientID = p.ClientID AND a.BankID = $1 AND a.ACHAccount AND NOT a.IsDeleted ORDER BY a.AccountID LIMIT 1)::varchar,
-    bool_or(p.Active), COALESCE((SELECT c.IsTrainingClient FROM Clients c WHERE c.ClientID = p.ClientID), false)
-  FROM ach_plans($1, NULL, 0) p
-  GROUP BY p.ClientID, p.ClientName, p.EIN, COALESCE(p.FromWeb, false)
-  ORDER BY p.ClientName, 4
-$$;
-
 -- The AP payments made by ACH (PaymentType 7) from accounts at the bank up to a date that are in no ACH batch yet, with the payee's ACH
 -- bank details.
 CREATE OR REPLACE FUNCTION GetOutgoingACHClientItemsPerBank(BankID integer, EndDate timestamp)
@@ -2031,11 +1837,4 @@ LANGUAGE sql STABLE AS $$
   SELECT i.ClientID, i.ClientName, i.EIN, NOT COALESCE(c.InActive, false), count(*)::integer, sum(i.Amount)
   FROM GetOutgoingACHClientItemsPerBank($1, $2) i JOIN Clients c ON c.ClientID = i.ClientID
   GROUP BY i.ClientID, i.ClientName, i.EIN, c.InActive ORDER BY i.ClientName
-$$;
-
--- ucAdmin (an invoice alert, when GetClientIDForInvoice fails): "SELECT * FROM dbo.[udfGetAssignedClients](<UserID>)" -> the associations the
--- user may work in (as LoadAllAssignedClients: every association not deleted).
-CREATE OR REPLACE FUNCTION udfGetAssignedClients(UserID integer) RETURNS TABLE (ClientID integer)
-LANGUAGE sql STABLE AS $$
-  SELECT c.ClientID FROM Clients c WHERE NOT c.IsDeleted ORDER BY c.ClientID
 $$;

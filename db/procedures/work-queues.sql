@@ -1932,10 +1932,6 @@ LANGUAGE sql STABLE AS $$ SELECT * FROM ArcStepDetail s WHERE s.StepID = $1 $$;
 CREATE OR REPLACE FUNCTION GetARTransactionFromID(p_ARTransactionID integer) RETURNS SETOF ARTransactionDetail
 LANGUAGE sql STABLE AS $$ SELECT * FROM ARTransactionDetail a WHERE a.ARTransactionID = $1 $$;
 
--- ArchitecturalProcessing: "EXEC LoadPostingCode <PostingCodeID>" -> the posting code a fee is charged with.
-CREATE OR REPLACE FUNCTION LoadPostingCode(p_PostingCodeID integer) RETURNS SETOF PostingCodeDetail
-LANGUAGE sql STABLE AS $$ SELECT * FROM PostingCodeDetail pc WHERE pc.PostingCodeID = $1 $$;
-
 -- ArchitecturalItem.LoadPrintedDocuments: "EXEC [LoadArchitecturalPrintedDocument] <ArchitecturalID>" -> the letters printed for the
 -- request (the step actions whose RefID is a printed document: PDOCID, the template's Name, the action's text as DisplayName).
 CREATE OR REPLACE FUNCTION LoadArchitecturalPrintedDocument(p_ArchitecturalID integer)
@@ -1961,18 +1957,10 @@ LANGUAGE sql STABLE AS $$
   WHERE NOT d.IsDeleted ORDER BY d.Description, d.ID
 $$;
 
--- frmTemplatesCE, frmCheckedlistItem, frmFieldCodeChooser...: "EXEC LoadFieldCodes <FieldCodeType>" -> the field codes of the kind
--- (-1: all).
-CREATE OR REPLACE FUNCTION LoadFieldCodes(p_FieldCodeType integer) RETURNS SETOF FieldCodes
-LANGUAGE sql STABLE AS $$
-  SELECT * FROM FieldCodes f WHERE NOT f.IsDeleted AND (coalesce($1, -1) = -1 OR f.FieldCodeType = $1) ORDER BY f.Code
-$$;
-
--- A template as Template's constructor reads it (FileExists: a file is named; who and when made or changed it are not kept).
+-- A template as Template's constructor reads it (FileExists: a file is named).
 DROP VIEW IF EXISTS TemplateRow CASCADE;
 CREATE VIEW TemplateRow AS
-  SELECT t.*, coalesce(t.FileName, '') <> '' AS FileExists, NULL::integer AS CreatedBy, NULL::timestamp AS DateCreated,
-    NULL::timestamp AS LastModified, NULL::integer AS ModifiedBy
+  SELECT t.*, coalesce(t.FileName, '') <> '' AS FileExists
   FROM Templates t;
 
 -- frmTemplatesCE, 062 frmStage: "EXEC LoadTemplate <TemplateID>" -> the template.
