@@ -2100,10 +2100,11 @@ LANGUAGE sql STABLE AS $$
     WHERE g.ClientID = $1 AND NOT coalesce(g.IsDeleted, false) AND g.PostingDate BETWEEN $3 AND $4 GROUP BY g.AccountID),
   budget AS (
     SELECT bl.AccountID, sum(bi.Amount) AS Amt
-    FROM Budgets b JOIN BudgetLines bl ON bl.BudgetID = b.BudgetID AND NOT coalesce(bl.IsDeleted, false)
+    FROM Budgets b JOIN Clients c ON c.ClientID = b.ClientID JOIN BudgetLines bl ON bl.BudgetID = b.BudgetID AND NOT coalesce(bl.IsDeleted, false)
       JOIN BudgetItems bi ON bi.BudgetLineID = bl.BudgetLineID AND NOT bi.IsDeleted
     WHERE b.ClientID = $1 AND b.Approved AND NOT b.IsDeleted
-      AND make_date(b.Year, bi.Month, 1) BETWEEN date_trunc('month', $3)::date AND $4::date
+      AND (make_date(b.Year, COALESCE(NULLIF(c.FYStartMonth, 0), 1), 1) + make_interval(months => bi.Month))::date
+          BETWEEN date_trunc('month', $3)::date AND $4::date
     GROUP BY bl.AccountID)
   SELECT x.CategoryName, x.AccountType, coalesce(sum(ac.Amt), 0)::numeric(19,4), coalesce(sum(bu.Amt), 0)::numeric(19,4),
          (coalesce(sum(ac.Amt), 0) - coalesce(sum(bu.Amt), 0))::numeric(19,4)

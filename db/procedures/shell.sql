@@ -1565,6 +1565,15 @@ LANGUAGE sql STABLE AS $$
   SELECT * FROM Banks b WHERE NOT b.IsDeleted AND NOT COALESCE(b.NoPositivePay, false) AND COALESCE(b.PPOutputType, 0) > 0 ORDER BY b.Name, b.Branch
 $$;
 
+-- frmMain / frmChangeOwnerWizard / the unit import: "EXEC GenerateNewAccountNumber <UnitID>, <OldAccountNumber>" -> the next account number
+-- of the home's association ("number|read only" where the association numbers its accounts itself).
+CREATE OR REPLACE FUNCTION GenerateNewAccountNumber(UnitID integer, OldAccountNumber varchar) RETURNS TABLE (AccountNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT (n.AccountNumber || '|' || CASE WHEN COALESCE(c.AccountNumbersRun, false) THEN '1' ELSE '0' END)::varchar
+  FROM Units u JOIN Clients c ON c.ClientID = u.ClientID, GetNextAvailableAccountNumber(u.ClientID, u.GroupID, u.UnitID) n
+  WHERE u.UnitID = $1
+$$;
+
 -- ===== Report category order, pictures, plat shapes =====
 
 -- frmCategoryOrder: "EXEC LoadClientAccountCategories <ClientID>" -> the account categories the association's accounts use (its own and the

@@ -1,6 +1,6 @@
 -- Sample rows for the shell group's later jobs: the field codes the template editors list and the
 -- demo data form edits, each with its demo value. Loading again sets the same rows.
-TRUNCATE FieldCodes RESTART IDENTITY;
+DELETE FROM FieldCodes WHERE Code IN ('[OwnerName]', '[UnitAddress]', '[AccountNumber]', '[ViolationDate]');
 INSERT INTO FieldCodes (FieldCodeType, Code, Label, Description, DemoData, Violation, WorkOrder, Statement, Delinquency, Architectural, Miscellaneous) VALUES
   (0, '[OwnerName]', 'Owner Name', 'The primary owner''s name', 'James Carter', true, true, true, true, true, true),
   (0, '[UnitAddress]', 'Unit Address', 'The home''s street address', '12 Willow Ln', true, true, true, true, true, true),
