@@ -1039,13 +1039,15 @@ $$;
 -- ===================================================================== statements (bill-ledger)
 
 -- frmRunStatements, frmTemplatesCE (the tree): "EXEC LoadChildClients objectType, objectID" -> the clients under a division
--- (0) or client (1), with how many clients and groups are under each (Children).
+-- (0) or client (1), with how many clients and groups are under each (Children) and how many of those are groups.
 CREATE OR REPLACE FUNCTION LoadChildClients(p_ObjectType integer, p_ObjectID integer)
-RETURNS TABLE (ClientID integer, ClientName varchar, DivisionID integer, ParentID integer, ParentType integer, Children integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, DivisionID integer, ParentID integer, ParentType integer, Inactive boolean, Children integer,
+               GroupChildren integer)
 LANGUAGE sql AS $$
-  SELECT c.ClientID, c.ClientName::varchar, c.DivisionID, c.ParentID, c.ParentType,
+  SELECT c.ClientID, c.ClientName::varchar, c.DivisionID, c.ParentID, c.ParentType, COALESCE(c.InActive, false),
          ((SELECT count(*) FROM Clients x WHERE x.ParentType = 1 AND x.ParentID = c.ClientID AND NOT COALESCE(x.IsDeleted, false))
-          + (SELECT count(*) FROM Groups g WHERE g.ClientID = c.ClientID AND NOT COALESCE(g.IsDeleted, false)))::integer
+          + (SELECT count(*) FROM Groups g WHERE g.ClientID = c.ClientID AND NOT COALESCE(g.IsDeleted, false)))::integer,
+         (SELECT count(*) FROM Groups g WHERE g.ClientID = c.ClientID AND NOT COALESCE(g.IsDeleted, false))::integer
   FROM Clients c
   WHERE NOT COALESCE(c.IsDeleted, false) AND COALESCE(c.ParentType, 0) = p_ObjectType AND COALESCE(c.ParentID, 0) = p_ObjectID
   ORDER BY c.ClientName;
