@@ -893,12 +893,29 @@ LANGUAGE sql AS $$
 $$;
 
 -- frmTransactionAccount, frmRentalUnitTransactionAccount, Statements, PrintEngine (coupons): "EXEC [LoadDefaultAutomationBankAccount]
--- clientID" -> the bank of the client's first active operating bank account, its name as the legal name on the remit block.
+-- clientID" -> the bank of the client's first active operating bank account, with the client's legal name (the payee on the
+-- remit block) and statement settings.
 CREATE OR REPLACE FUNCTION LoadDefaultAutomationBankAccount(p_ClientID integer)
-RETURNS TABLE (AccountID integer, LegalName varchar, BankID integer, Name varchar, ShortName varchar, Branch varchar, BranchIdentifier varchar, Office varchar, Contact varchar, Address1 varchar, Address2 varchar, City varchar, State varchar, Zip varchar, Country varchar, Fax varchar, Mobile varchar, RoutingNumber varchar, DepositRoutingNumber varchar, AltDestinationRoutingNumber varchar, Fractional varchar, RemitAddress1 varchar, RemitAddress2 varchar, RemitCity varchar, RemitState varchar, RemitZip varchar, RemitCountry varchar, BankFormatID integer, ACHCompanyIDType integer, CouponSettingID integer, CustomFileID integer, IntegrationPartnerID integer, LockboxType integer, ManualLockboxTaskAgentJobID integer, TaskAgentCredentialId integer, ScanLineType integer, PPOutputType integer, MgmtCoID varchar, ELMENIAMgmtCoAuthKey varchar, CABMOHUname varchar, CABMOHPword varchar, PPBIAPICode varchar, PPBIBEBCompanyID varchar, PPBIPWD varchar, NoPositivePay boolean, RemoveTAcctExtension boolean, UnbalancedACH boolean, UseAdvancedIntegration integer, UseCheckaltIntegration boolean, UseNachaWebHeader boolean)
+RETURNS TABLE (AccountID integer, LegalName varchar, ClientStatementNote text, UseDefaultStatementSettings boolean, ZeroBalanceStatements
+               boolean, BankID integer, Name varchar, ShortName varchar, Branch varchar, BranchIdentifier varchar, Office varchar, Contact
+               varchar, Address1 varchar, Address2 varchar, City varchar, State varchar, Zip varchar, Country varchar, Fax varchar, Mobile
+               varchar, RoutingNumber varchar, DepositRoutingNumber varchar, AltDestinationRoutingNumber varchar, Fractional varchar,
+               RemitAddress1 varchar, RemitAddress2 varchar, RemitCity varchar, RemitState varchar, RemitZip varchar, RemitCountry varchar,
+               BankFormatID integer, ACHCompanyIDType integer, CouponSettingID integer, CustomFileID integer, IntegrationPartnerID integer,
+               LockboxType integer, ManualLockboxTaskAgentJobID integer, TaskAgentCredentialId integer, ScanLineType integer, PPOutputType
+               integer, MgmtCoID varchar, ELMENIAMgmtCoAuthKey varchar, CABMOHUname varchar, CABMOHPword varchar, PPBIAPICode varchar,
+               PPBIBEBCompanyID varchar, PPBIPWD varchar, NoPositivePay boolean, RemoveTAcctExtension boolean, UnbalancedACH boolean,
+               UseAdvancedIntegration integer, UseCheckaltIntegration boolean, UseNachaWebHeader boolean)
 LANGUAGE sql AS $$
-  SELECT a.AccountID, b.Name, b.BankID, b.Name, b.ShortName, b.Branch, b.BranchIdentifier, b.Office, b.Contact, b.Address1, b.Address2, b.City, b.State, b.Zip, b.Country, b.Fax, b.Mobile, b.RoutingNumber, b.DepositRoutingNumber, b.AltDestinationRoutingNumber, b.Fractional, b.RemitAddress1, b.RemitAddress2, b.RemitCity, b.RemitState, b.RemitZip, b.RemitCountry, b.BankFormatID, b.ACHCompanyIDType, b.CouponSettingID, b.CustomFileID, b.IntegrationPartnerID, b.LockboxType, b.ManualLockboxTaskAgentJobID, b.TaskAgentCredentialId, b.ScanLineType, b.PPOutputType, b.MgmtCoID, b.ELMENIAMgmtCoAuthKey, b.CABMOHUname, b.CABMOHPword, b.PPBIAPICode, b.PPBIBEBCompanyID, b.PPBIPWD, b.NoPositivePay, b.RemoveTAcctExtension, b.UnbalancedACH, b.UseAdvancedIntegration, b.UseCheckaltIntegration, b.UseNachaWebHeader
-  FROM Accounts a JOIN Banks b ON b.BankID = a.BankID AND NOT COALESCE(b.IsDeleted, false)
+  SELECT a.AccountID, COALESCE(NULLIF(c.LegalName, ''), c.ClientName)::varchar, c.StatementNote::text, COALESCE(c.UseDefaultStatementSettings, true),
+         COALESCE(c.ZeroBalanceStatements, false), b.BankID, b.Name, b.ShortName, b.Branch, b.BranchIdentifier, b.Office, b.Contact,
+         b.Address1, b.Address2, b.City, b.State, b.Zip, b.Country, b.Fax, b.Mobile, b.RoutingNumber, b.DepositRoutingNumber,
+         b.AltDestinationRoutingNumber, b.Fractional, b.RemitAddress1, b.RemitAddress2, b.RemitCity, b.RemitState, b.RemitZip,
+         b.RemitCountry, b.BankFormatID, b.ACHCompanyIDType, b.CouponSettingID, b.CustomFileID, b.IntegrationPartnerID, b.LockboxType,
+         b.ManualLockboxTaskAgentJobID, b.TaskAgentCredentialId, b.ScanLineType, b.PPOutputType, b.MgmtCoID, b.ELMENIAMgmtCoAuthKey,
+         b.CABMOHUname, b.CABMOHPword, b.PPBIAPICode, b.PPBIBEBCompanyID, b.PPBIPWD, b.NoPositivePay, b.RemoveTAcctExtension,
+         b.UnbalancedACH, b.UseAdvancedIntegration, b.UseCheckaltIntegration, b.UseNachaWebHeader
+  FROM Accounts a JOIN Banks b ON b.BankID = a.BankID AND NOT COALESCE(b.IsDeleted, false) JOIN Clients c ON c.ClientID = a.ClientID
   WHERE a.ClientID = p_ClientID AND a.BankID > 0 AND NOT COALESCE(a.IsDeleted, false) AND NOT COALESCE(a.Inactive, false)
   ORDER BY COALESCE(a.Reserve, false), a.AccountNumber LIMIT 1;
 $$;
@@ -1095,12 +1112,12 @@ LANGUAGE sql AS $$
 $$;
 
 -- frmRunStatements (detailed formats): "EXEC [GetStatementARTransactionBalancesByClient] clientID, endDate" -> the client's
--- accounts' entries up to the date that are still open (the amount not applied), by posting code.
+-- accounts' entries up to the date that are still open (the amount not applied: OpenAmount, Balance), by posting code.
 CREATE OR REPLACE FUNCTION GetStatementARTransactionBalancesByClient(p_ClientID integer, p_EndDate timestamp)
 RETURNS TABLE (ARTransactionID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, PostingDate timestamp, Description varchar,
-               Amount numeric(19,4), OpenAmount numeric(19,4))
+               Amount numeric(19,4), OpenAmount numeric(19,4), Balance numeric(19,4))
 LANGUAGE sql AS $$
-  SELECT x.* FROM (
+  SELECT x.*, x.OpenAmount FROM (
     SELECT t.ARTransactionID, t.UnitAccountID, t.TAcctID, t.PostingCodeID, t.PostingDate, t.Description, t.Amount,
            (t.Amount - sign(t.Amount) * COALESCE((SELECT sum(ap.Amount) FROM AppliedPayments ap
                                                   WHERE (ap.ARTransChargeID = t.ARTransactionID OR ap.ARTransPaymentID = t.ARTransactionID)
