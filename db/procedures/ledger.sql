@@ -1205,16 +1205,19 @@ $$;
 
 -- ===================================================================== banking (bill-ledger)
 
--- frmBankManagement (pre-notes and NACHA files): "EXEC GetACHClientsPerBank bankID" -> the clients with active recurring
--- automatic payment plans drafted through the bank, with their EIN, ACH company ID, bank account number and plan count.
+-- frmBankManagement (pre-notes and NACHA files), frmMain (ACH runs): "EXEC GetACHClientsPerBank bankID" -> the clients with active
+-- recurring automatic payment plans drafted through the bank, with their EIN, ACH company ID, bank account number and plan count,
+-- the bank's stored ACH activation value (Active) and whether the client is a training client.
 CREATE OR REPLACE FUNCTION GetACHClientsPerBank(p_BankID integer)
 RETURNS TABLE (ClientID integer, ClientName varchar, EIN varchar, ACHDescription varchar, ACHCompanyID varchar, BankAccountNumber varchar,
-               FromWeb boolean, ACHCount integer)
+               FromWeb boolean, ACHCount integer, Active text, IsTrainingClient boolean)
 LANGUAGE sql AS $$
   SELECT p.ClientID, p.ClientName, p.EIN, p.ACHDescription, p.ACHCompanyID,
          (SELECT a.BankAccountNumber::varchar FROM Accounts a WHERE a.ClientID = p.ClientID AND a.BankID = p_BankID AND NOT COALESCE(a.IsDeleted, false)
           ORDER BY COALESCE(a.ACHAccount, false) DESC, a.AccountID LIMIT 1),
-         COALESCE(p.FromWeb, false), count(*)::integer
+         COALESCE(p.FromWeb, false), count(*)::integer,
+         (SELECT b.ACHClientsActive FROM Banks b WHERE b.BankID = p_BankID),
+         COALESCE((SELECT c.IsTrainingClient FROM Clients c WHERE c.ClientID = p.ClientID), false)
   FROM ach_plans(p_BankID, NULL, 0) p
   GROUP BY p.ClientID, p.ClientName, p.EIN, p.ACHDescription, p.ACHCompanyID, COALESCE(p.FromWeb, false)
   ORDER BY p.ClientID, COALESCE(p.FromWeb, false);
