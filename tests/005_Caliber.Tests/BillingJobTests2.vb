@@ -52,6 +52,27 @@ Public Class BillingJobTests2
                 End Sub)
     End Sub
 
+    ' The next posting date the preview shows: the posting day of each period of the frequency from
+    ' the start month (a short month's last day for a day it lacks), the first one after the last run.
+    <Fact>
+    Public Sub BillingPreview_NextPostingDate_FollowsTheFrequencyThePostingDayAndTheLastRun()
+        Exec("DELETE FROM BillingRuns; DELETE FROM BillingRecords;" &
+             "INSERT INTO BillingRecords (ClientID, Name, PostingCodeID, Amount, CalcType, PostingDay, Frequency, StartDate, EndDate) VALUES " &
+             "(1, 'Monthly', 1, 10, 0, 31, 0, '2099-01-01', '2099-12-31'), (1, 'Quarterly', 1, 10, 0, 31, 1, '2099-02-01', '2099-12-31'), " &
+             "(1, 'Run', 1, 10, 0, 1, 0, '2099-01-01', '2099-12-31');" &
+             "INSERT INTO BillingRuns (BillingRecordID, ClientID, RunDate, PostingDate) SELECT BillingRecordID, 1, '2099-01-01', '2099-01-01' FROM BillingRecords WHERE Name = 'Run'")
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmBillingPreviewDX(True, 600, 800, False)
+                        f.LoadForm()
+                        Dim records = Nodes(CType(Member(f, "_tvMain"), DevExpress.XtraTreeList.TreeList)).Select(Function(n) TryCast(n.Tag, Common_Objects.BillingRecord)) _
+                                      .Where(Function(r) r IsNot Nothing).ToDictionary(Function(r) r.Name, Function(r) r.NextPostingDate.Date)
+                        Assert.Equal(#1/31/2099#, records("Monthly"))
+                        Assert.Equal(#2/28/2099#, records("Quarterly"))
+                        Assert.Equal(#2/1/2099#, records("Run"))
+                    End Using
+                End Sub)
+    End Sub
+
     ' Statements (StatementDataLoader): the period is read in slices; the lines keep the balance
     ' brought forward of the first slice, every entry, and the ending balance of the last slice.
     <Fact>
