@@ -78,6 +78,8 @@ Public Class ShellJobTests2
     <Fact>
     Public Sub Contact_SavedWithAFamilyMemberAndAPet_LoadsThemBack()
         Dim er As String = ""
+        ' The sample book has no family members or pets; those of an earlier run go.
+        Assert.True(mDB.Data.ExecuteSQL("DELETE FROM FamilyMembers; DELETE FROM Pets", er), er)
         Dim c As New CommonClasses.Contact(Cp) With {.FirstName1 = "Rosa", .LastName1 = "Lopez", .DisplayName = "Rosa Lopez"}
         c.FamilyMembers.Add(New CommonClasses.FamilyMember With {.Name = "Leo Lopez"})
         c.Pets.Add(New CommonClasses.Pet With {.Name = "Biscuit", .Type = "Dog"})
@@ -137,7 +139,8 @@ Public Class ShellJobTests2
                     Using f As New Caliber.frmMaintenanceCompany()
                         f.Show()
                         Dim grid = CType(Member(f, "dgMaterials"), DataGridView)
-                        Dim row As DataGridViewRow = grid.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells(0).Value) = "FLT-20")
+                        Dim row As DataGridViewRow = grid.Rows.Cast(Of DataGridViewRow).Single(Function(r) CType(r.Tag, Common_Objects.Material).MaterialID = m.MaterialID)
+                        Assert.Equal("FLT-20", CStr(row.Cells(0).Value))
                         Assert.Equal("Pool filter cartridge", CStr(row.Cells(1).Value))
                         Assert.Equal(42.5D, CType(row.Tag, Common_Objects.Material).UnitPrice)
                     End Using
@@ -150,6 +153,7 @@ Public Class ShellJobTests2
     Public Sub Vendor_ASavedPrimaryContactLoadsFirst()
         Dim er As String = ""
         Dim d = mDB.Data
+        Assert.True(d.ExecuteSQL("DELETE FROM VendorContacts WHERE VendorID = 2", er), er)
         For Each c In {New APClasses.VendorContact(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.VendorID = 2, .Name = "Alex Young"},
                        New APClasses.VendorContact(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.VendorID = 2, .Name = "Sam Patel", .IsPrimary = True}}
             Assert.True(c.Save(er), er)
