@@ -2032,10 +2032,3 @@ LANGUAGE sql STABLE AS $$
   FROM GetOutgoingACHClientItemsPerBank($1, $2) i JOIN Clients c ON c.ClientID = i.ClientID
   GROUP BY i.ClientID, i.ClientName, i.EIN, c.InActive ORDER BY i.ClientName
 $$;
-
--- ucAdmin (an invoice alert, when GetClientIDForInvoice fails): "SELECT * FROM dbo.[udfGetAssignedClients](<UserID>)" -> the associations the
--- user may work in (as LoadAllAssignedClients: every association not deleted).
-CREATE OR REPLACE FUNCTION udfGetAssignedClients(UserID integer) RETURNS TABLE (ClientID integer)
-LANGUAGE sql STABLE AS $$
-  SELECT c.ClientID FROM Clients c WHERE NOT c.IsDeleted ORDER BY c.ClientID
-$$;
