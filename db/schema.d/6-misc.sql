@@ -37,3 +37,7 @@ ALTER TABLE FieldCodes ADD COLUMN IF NOT EXISTS Source varchar;
 ALTER TABLE FieldCodes ADD COLUMN IF NOT EXISTS SourceCC varchar;
 ALTER TABLE FieldCodes ADD COLUMN IF NOT EXISTS SourceVendor varchar;
 ALTER TABLE FieldCodes ADD COLUMN IF NOT EXISTS ColumnName varchar;
+
+-- DelinquencyProcess(row) reads the client a process belongs to (LoadDelinquencyProcess and the
+-- other process loads).
+ALTER TABLE DelinquencyProcesses ADD COLUMN IF NOT EXISTS ClientID integer;

@@ -69,4 +69,29 @@ Public Class PaymentsJobTests2
                     End Using
                 End Sub)
     End Sub
+
+    ' A client's delinquency process (ClientDelinquencyProcess, from the loads the delinquency
+    ' viewer makes for an account): the client's posting codes for the process, and its override
+    ' of the process's start days and balances saved by its class, replace the process's own.
+    <Fact>
+    Public Sub ClientDelinquencyProcess_TakesTheClientsOverrideAndPostingCodes()
+        Exec("DELETE FROM DelinquencyProcessOverrides WHERE ClientID = 1; DELETE FROM LinkClientPCtoDelinquencyProcess WHERE ClientID = 1; DELETE FROM DelinquencyProcesses WHERE ProcessID = 903; " &
+             "INSERT INTO DelinquencyProcesses (ProcessID, ProcessName, DaysToStartProcess, MinimumBalance, MaximumBalance) VALUES (903, 'Late Dues', 30, 50, 0); " &
+             "INSERT INTO LinkClientPCtoDelinquencyProcess (DelinquencyProcessID, ClientID, PostingCodeID) VALUES (903, 1, 1), (903, 2, 4)")
+        Dim er As String = ""
+        Dim ov As New Common_Objects.ClientDelinquencyProcessOverride(1, 903) With {.DaysToStartProcess = 45, .MinimumBalance = 100D}
+        Assert.True(ov.Save(er), er)
+        Dim ds As New DataSet, links As New DataSet
+        Assert.True(mDB.Data.SelectFill("EXEC [LoadDelinquencyProcess] 903", "Process", ds, er), er)
+        Assert.True(mDB.Data.SelectFillDataset("EXEC [LoadClientDelinquencySettingsByClient] 1", "Links", links, er), er)
+        links.Tables(0).TableName = "DPLinks"
+        links.Tables(1).TableName = "DFTLinks"
+        ds.Tables.Add(links.Tables(0).Copy)
+        ds.Tables.Add(links.Tables(1).Copy)
+        Assert.True(mDB.Data.SelectFill("EXEC [LoadClientProcessOverride] 1,903", "ClientProcessOverrides", ds, er), er)
+        Assert.True(mDB.Data.SelectFill("EXEC [LoadClientDelinquencyOverrides] 1", "ClientStageOverrides", ds, er), er)
+        Assert.True(mDB.Data.SelectFill("EXEC [LoadAllClientDelinquencyStageFeeOverrides] 1", "ClientStageFeeOverrides", ds, er), er)
+        Dim cdp As New Common_Objects.ClientDelinquencyProcess(1, New Common_Objects.DelinquencyProcess(ds.Tables("Process").Rows(0)), ds)
+        Assert.Equal("45|100.00|1", cdp.DaysToStartProcess & "|" & cdp.MinimumBalance.ToString("0.00") & "|" & String.Join(",", cdp.PostingCodeIDs.Cast(Of Integer)))
+    End Sub
 End Class
