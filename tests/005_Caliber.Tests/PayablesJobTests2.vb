@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports Xunit
 
 ' Payables jobs (vendor contacts) through the program's own classes on the local database
@@ -10,6 +11,8 @@ Public Class PayablesJobTests2
     Public Sub New(db As LocalDatabase)
         mDB = db
         SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+        Caliber.Globals.DT = mDB.Data
+        Common_Objects.Globals.DT = mDB.Data
     End Sub
 
     ' Vendor contacts (Vendor.LoadVendorContacts): contacts saved by their class are read back by
@@ -27,5 +30,32 @@ Public Class PayablesJobTests2
         Assert.Equal("", er)
         Assert.Equal({"Lena Ortiz|True", "Ray Moss|False"}, v.Contacts.Select(Function(x) x.Name & "|" & x.IsPrimary).ToArray())
         Assert.Equal("Lena Ortiz", v.PrimaryContactName)
+    End Sub
+
+    ' The vendors toolbox (frmVendors) on an association lists the vendors assigned to it, and on
+    ' the whole company every vendor.
+    <Fact>
+    Public Sub VendorsToolbox_ListsTheAssociationsVendorsOrAll()
+        Dim er As String = ""
+        Assert.True(mDB.Data.ExecuteSQL("DELETE FROM VendorAssignments WHERE RefType = 1 AND RefID = 1; INSERT INTO VendorAssignments (VendorID, RefType, RefID) VALUES (1, 1, 1)", er), er)
+        Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+        Dim listed = Function(level As Integer) As Integer()
+                         Dim ids As Integer() = Nothing
+                         Sta.Run(Sub()
+                                     ' Not disposed: its Dispose raises SelectionChanged, which needs the main window.
+                                     Dim f As New Caliber.frmVendors()
+                                     GetType(Caliber.frmVendors).GetField("level", Any).SetValue(f, level)
+                                     GetType(Caliber.frmVendors).GetField("refID", Any).SetValue(f, If(level = 1, 1, 0))
+                                     GetType(Caliber.frmVendors).GetField("_bwLoad", Any).SetValue(f, New System.ComponentModel.BackgroundWorker())
+                                     Dim e As New System.ComponentModel.DoWorkEventArgs(Nothing)
+                                     GetType(Caliber.frmVendors).GetMethod("bwLoad_DoWork", Any).Invoke(f, {Nothing, e})
+                                     Assert.True(CBool(e.Result))
+                                     Dim grid = CType(GetType(Caliber.frmVendors).GetField("_dgMain", Any).GetValue(f), ControlsLib.DJDataGridView)
+                                     ids = grid.AllRows.Cast(Of System.Windows.Forms.DataGridViewRow).Select(Function(r) CInt(CType(r.Tag, DataRow)("VendorID"))).OrderBy(Function(x) x).ToArray()
+                                 End Sub)
+                         Return ids
+                     End Function
+        Assert.Equal({1}, listed(1))
+        Assert.Equal({1, 2}, listed(-1))
     End Sub
 End Class
