@@ -1978,3 +1978,75 @@ CREATE VIEW TemplateRow AS
 -- frmTemplatesCE, 062 frmStage: "EXEC LoadTemplate <TemplateID>" -> the template.
 CREATE OR REPLACE FUNCTION LoadTemplate(p_TemplateID integer) RETURNS SETOF TemplateRow
 LANGUAGE sql STABLE AS $$ SELECT * FROM TemplateRow t WHERE t.TemplateID = $1 $$;
+
+-- ===== Violations (frmDXViolationViewer) =====
+
+-- The violations as the viewer lists them: the home and its current owner, the knowledge-base category and item, the
+-- inspector, the latest action (its date, author and the letter template waiting to print when not printed), the next
+-- action date (the latest action's manual date, else its date plus its stage's follow-up days), the next hearing, the
+-- item's fine, the notes, and the status text (Past Due: open and the next action date gone by).
+DROP VIEW IF EXISTS ViolationViewerRow CASCADE;
+CREATE VIEW ViolationViewerRow AS
+  SELECT y.*, CASE WHEN y.Status = 0 AND y.NextActionDate < now()::date THEN 'Past Due'
+                   WHEN y.Status = 0 THEN 'Open' WHEN y.Status = 1 THEN 'Closed' WHEN y.Status = 2 THEN 'Monitored'
+                   WHEN y.Status = 3 THEN 'Bypassed' ELSE 'Past Due' END::varchar AS StatusText,
+    to_char(y.NextActionDate, 'MM/DD/YYYY') AS NextActionDateString
+  FROM (
+    SELECT false AS colPrint, v.ViolationID, v.ViolationNumber::varchar AS ViolationNumber, v.ClientID, c.ClientName::varchar AS ClientName,
+      v.GroupID, g.GroupName::varchar AS GroupName, v.UnitID, v.UnitAccountID, ua.AccountNumber::varchar AS UnitAccountNumber,
+      (SELECT ct.DisplayName::varchar FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID
+       WHERE l.UnitAccountID = v.UnitAccountID ORDER BY l.IsPrimary DESC LIMIT 1) AS DisplayName,
+      (SELECT lg.Name::varchar FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID
+         JOIN Languages lg ON lg.LanguageId = ct.PreferredLanguageID
+       WHERE l.UnitAccountID = v.UnitAccountID ORDER BY l.IsPrimary DESC LIMIT 1) AS PreferredLanguage,
+      u.Address1::varchar AS Address, u.LotNumber, u.UnitNumber::varchar AS UnitNumber, u.DriveOrder, v.KBCatID, k.CategoryName::varchar AS CategoryName,
+      v.KBItemID, i.ItemName::varchar AS ItemName, v.InspectorID, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, ''))::varchar AS Inspector,
+      v.RequiredAction, v.Description, v.ViolationDate, v.ClosedDate, v.Status, v.Print, v.MonitoredReasonID, mr.Reason::varchar AS MonitoredReason,
+      la.ActionDate AS LastVActionDate, la.Author::varchar AS LastVActionPerson, la.StageID,
+      CASE WHEN la.Printed THEN NULL ELSE la.TemplateName END::varchar AS TemplateName,
+      coalesce(la.ManualNextActionDate, la.ActionDate + make_interval(days => coalesce(st.FollowUpDays, 0)), v.ViolationDate) AS NextActionDate,
+      (SELECT min(h.HearingDate) FROM Hearings h WHERE h.ViolationID = v.ViolationID AND NOT h.IsDeleted AND h.HearingDate >= now()::date) AS HearingDate,
+      i.FineAmount AS NextFineAmount,
+      (SELECT n.Note::text FROM Notes n WHERE n.RefType = 5 AND n.RefID = v.ViolationID AND NOT n.IsDeleted ORDER BY n.NoteDate DESC, n.NoteID DESC LIMIT 1) AS MostRecentNote,
+      (SELECT string_agg(n.Note::text, E'\n' ORDER BY n.NoteDate, n.NoteID) FROM Notes n WHERE n.RefType = 5 AND n.RefID = v.ViolationID AND NOT n.IsDeleted) AS AllNotes,
+      c.InActive AS ClientInactive, c.DivisionID, v.IsDeleted
+    FROM Violations v
+      LEFT JOIN Clients c ON c.ClientID = v.ClientID LEFT JOIN Groups g ON g.GroupID = v.GroupID LEFT JOIN Units u ON u.UnitID = v.UnitID
+      LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = v.UnitAccountID LEFT JOIN KBCategories k ON k.KBCatID = v.KBCatID
+      LEFT JOIN KBItems i ON i.KBItemID = v.KBItemID LEFT JOIN Employees e ON e.EmployeeID = v.InspectorID
+      LEFT JOIN ViolationMonitoredReasons mr ON mr.ReasonID = v.MonitoredReasonID
+      LEFT JOIN LATERAL (SELECT a.* FROM ViolationActions a WHERE a.ViolationID = v.ViolationID AND NOT a.IsDeleted
+                         ORDER BY a.ActionDate DESC, a.VActionID DESC LIMIT 1) la ON true
+      LEFT JOIN NotificationStages st ON st.StageID = la.StageID
+  ) y;
+
+-- frmDXViolationViewer: "EXEC LoadViolations <UnitID>, <GroupID>, <ClientID>, <DivisionID>, <all>, <awaiting printing>, <open>,
+-- <past due>, <monitored>, <closed>, <bypassed> (flags 1/0), <custom dates>, <from>, <to>, <InspectorID>, <KBCatID>, <KBItemID>,
+-- <date from: 0 created, 1 last status, 2 last action>, <UserID>, <show inactive associations>" -> the violations of the scope
+-- (0: any) in the chosen statuses (awaiting printing: a letter waits), dates, category and item; the inspector filters
+-- only when it is not the viewing user (the viewer sends the user for "any inspector").
+CREATE OR REPLACE FUNCTION LoadViolations(p_UnitID integer, p_GroupID integer, p_ClientID integer, p_DivisionID integer, p_All integer,
+  p_AwaitingPrinting integer, p_Open integer, p_PastDue integer, p_Monitored integer, p_Closed integer, p_Bypassed integer, p_CustomDates integer,
+  p_DateStart timestamp, p_DateEnd timestamp, p_InspectorID integer, p_KBCatID integer, p_KBItemID integer, p_DateFromOption integer, p_UserID integer,
+  p_ShowInactiveClients integer)
+RETURNS SETOF ViolationViewerRow
+LANGUAGE sql STABLE AS $$
+  SELECT r.* FROM ViolationViewerRow r
+  WHERE NOT r.IsDeleted
+    AND (coalesce($1, 0) = 0 OR r.UnitID = $1) AND (coalesce($2, 0) = 0 OR r.GroupID = $2) AND (coalesce($3, 0) = 0 OR r.ClientID = $3)
+    AND (coalesce($4, 0) = 0 OR r.DivisionID = $4) AND (coalesce($20, 0) <> 0 OR NOT coalesce(r.ClientInactive, false))
+    AND (coalesce($5, 0) <> 0
+         OR (coalesce($6, 0) <> 0 AND r.TemplateName IS NOT NULL AND r.Print)
+         OR (coalesce($7, 0) <> 0 AND r.StatusText = 'Open') OR (coalesce($8, 0) <> 0 AND r.StatusText = 'Past Due')
+         OR (coalesce($9, 0) <> 0 AND r.Status = 2) OR (coalesce($10, 0) <> 0 AND r.Status = 1) OR (coalesce($11, 0) <> 0 AND r.Status = 3))
+    AND (coalesce($12, 0) = 0 OR CASE coalesce($18, 0) WHEN 2 THEN coalesce(r.LastVActionDate, r.ViolationDate)
+                                                      WHEN 1 THEN coalesce(r.ClosedDate, r.LastVActionDate, r.ViolationDate)
+                                                      ELSE r.ViolationDate END BETWEEN coalesce($13, '-infinity') AND coalesce($14, 'infinity'))
+    AND (coalesce($15, 0) = 0 OR $15 = $19 OR r.InspectorID = $15)
+    AND (coalesce($16, 0) = 0 OR r.KBCatID = $16) AND (coalesce($17, 0) = 0 OR r.KBItemID = $17)
+  ORDER BY r.ViolationDate DESC
+$$;
+
+-- frmDXViolationViewer: "[ReloadViolation] @ViolationID" -> the violation's viewer row again.
+CREATE OR REPLACE FUNCTION ReloadViolation(p_ViolationID integer) RETURNS SETOF ViolationViewerRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM ViolationViewerRow r WHERE r.ViolationID = $1 $$;

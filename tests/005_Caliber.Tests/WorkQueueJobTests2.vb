@@ -162,4 +162,25 @@ Public Class WorkQueueJobTests2
         Assert.Equal({21, stage.OverrideID}, {back.NumberOfDays, back.OverrideID})
         Assert.True(back.Excluded)
     End Sub
+
+    ' Violations (frmDXViolationViewer): a violation saved on a home is listed by the viewer's load
+    ' when open violations are asked for, as Open with its home, and not among the closed ones.
+    <Fact>
+    Public Sub ASavedViolation_IsListedByTheViewerByItsStatus()
+        Dim er As String = "", number = "V" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim v As New Common_Objects.Violation() With {.ViolationNumber = number, .ClientID = 1, .GroupID = 1, .UnitID = 1, .UnitAccountID = 1,
+            .ViolationDate = Today, .Description = "Trash cans left out", .Status = AlmeVo.Enums.ViolationStatuses.Open,
+            .MonitoredReasonID = Scalar("EXEC addviolationmonitoredreason 'Owner notified', 1")} ' SaveViolation takes the reason without a default
+
+        Assert.True(v.Save(er), er)
+        Dim listed = Function(open As Integer, closed As Integer)
+                         Dim ds As New DataSet
+                         Assert.True(mDB.Data.SelectFill("EXEC LoadViolations 0, 0, 1, 0, 0, 0, " & open & ", 0, 0, " & closed & ", 0, 0, NULL, NULL, 1, 0, 0, 0, 1, 0", "V", ds, er), er)
+                         Return ds.Tables("V").Select("ViolationNumber = '" & number & "'")
+                     End Function
+        Dim row = listed(1, 0).Single()
+        Assert.Equal("Open", row("StatusText"))
+        Assert.Equal(1, CInt(row("UnitID")))
+        Assert.Empty(listed(0, 1))
+    End Sub
 End Class
