@@ -2050,3 +2050,58 @@ $$;
 -- frmDXViolationViewer: "[ReloadViolation] @ViolationID" -> the violation's viewer row again.
 CREATE OR REPLACE FUNCTION ReloadViolation(p_ViolationID integer) RETURNS SETOF ViolationViewerRow
 LANGUAGE sql STABLE AS $$ SELECT * FROM ViolationViewerRow r WHERE r.ViolationID = $1 $$;
+
+-- ===== The knowledge base an association uses, inspectors, letters (frmViolation, frmProblem, frmKBSettings) =====
+
+-- frmKBSettings: "EXEC KBClientAssignCategory <checked 1/0>, <KBCatID>, <ClientID>" / "EXEC KBClientAssignItem <checked>, <KBItemID>,
+-- <ClientID>" set whether the association uses the category or item.
+CREATE OR REPLACE FUNCTION KBClientAssignCategory(p_Assigned integer, p_KBCatID integer, p_ClientID integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM ClientKBAssignments WHERE ClientID = $3 AND AssignType = 0 AND AssignID = $2;
+  INSERT INTO ClientKBAssignments (ClientID, AssignType, AssignID, Assigned) VALUES ($3, 0, $2, coalesce($1, 0) <> 0);
+$$;
+CREATE OR REPLACE FUNCTION KBClientAssignItem(p_Assigned integer, p_KBItemID integer, p_ClientID integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM ClientKBAssignments WHERE ClientID = $3 AND AssignType = 1 AND AssignID = $2;
+  INSERT INTO ClientKBAssignments (ClientID, AssignType, AssignID, Assigned) VALUES ($3, 1, $2, coalesce($1, 0) <> 0);
+$$;
+
+-- frmViolation (0), frmProblem (1), frmKBSettings: "EXEC LoadClientKBCategories <KBCatType>, <ClientID>" -> the categories of the
+-- kind, with whether the association uses each (Assigned).
+CREATE OR REPLACE FUNCTION LoadClientKBCategories(p_KBCatType integer, p_ClientID integer)
+RETURNS TABLE (KBCatID integer, CategoryName varchar, KBCatType integer, Inactive boolean, Assigned boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT k.KBCatID, k.CategoryName::varchar, k.KBCatType, coalesce(k.Inactive, false),
+    coalesce((SELECT a.Assigned FROM ClientKBAssignments a WHERE a.ClientID = $2 AND a.AssignType = 0 AND a.AssignID = k.KBCatID), true)
+  FROM KBCategories k WHERE k.KBCatType = $1 AND NOT coalesce(k.IsDeleted, false) ORDER BY k.CategoryName
+$$;
+
+-- frmViolation, frmProblem, frmKBSettings: "EXEC LoadClientKBItems <KBCatID>, <ClientID>" -> the category's items, with whether the
+-- association uses each and its own required action (OVRRequiredAction).
+CREATE OR REPLACE FUNCTION LoadClientKBItems(p_KBCatID integer, p_ClientID integer)
+RETURNS TABLE (KBItemID integer, KBItemType integer, KBCatID integer, ItemName varchar, RequiredAction text, Score integer, QuickPicker boolean,
+  ViolationType integer, Inactive boolean, OVRRequiredAction text, Assigned boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT i.KBItemID, i.KBItemType, i.KBCatID, i.ItemName::varchar, i.RequiredAction::text, i.Score, coalesce(i.QuickPicker, false), i.ViolationType,
+    coalesce(i.Inactive, false),
+    (SELECT o.RequiredAction::text FROM KBItemOverrides o WHERE o.KBItemID = i.KBItemID AND o.ClientID = $2 ORDER BY o.ID DESC LIMIT 1),
+    coalesce((SELECT a.Assigned FROM ClientKBAssignments a WHERE a.ClientID = $2 AND a.AssignType = 1 AND a.AssignID = i.KBItemID), true)
+  FROM KBItems i WHERE i.KBCatID = $1 AND NOT coalesce(i.IsDeleted, false) ORDER BY i.ItemName
+$$;
+
+-- frmViolation, frmProblem: "EXEC LoadProblemInspectors" -> the employees who may inspect (InspectorID, Inspector, Active).
+CREATE OR REPLACE FUNCTION LoadProblemInspectors() RETURNS TABLE (InspectorID integer, Inspector text, Active boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT e.EmployeeID, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')), coalesce(e.Active, true)
+  FROM Employees e WHERE NOT coalesce(e.IsDeleted, false) ORDER BY 2
+$$;
+
+-- frmViolation, frmProblem: "[LoadLettersForViolationsAndWorkOrders] @RefType, @RefID" -> the letters printed for the violation or
+-- work order (the printed documents of the object, with their template).
+CREATE OR REPLACE FUNCTION LoadLettersForViolationsAndWorkOrders(p_RefType integer, p_RefID integer)
+RETURNS TABLE (RefType integer, RefID integer, PDocID integer, ActionDate timestamp, TemplateName varchar, Username text)
+LANGUAGE sql STABLE AS $$
+  SELECT p.RefType, p.RefID, p.PDocID, coalesce(p.DatePrinted, p.DateCreated)::timestamp, t.Name::varchar, ''::text
+  FROM PrintedDocuments p LEFT JOIN Templates t ON t.TemplateID = p.TemplateID
+  WHERE p.RefType = $1 AND p.RefID = $2 AND NOT coalesce(p.IsDeleted, false) ORDER BY 4, p.PDocID
+$$;

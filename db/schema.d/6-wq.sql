@@ -156,3 +156,7 @@ CREATE TABLE IF NOT EXISTS ClientArchitecturalStageOverrides (OverrideID serial 
   DisplayOrder integer, Excluded boolean NOT NULL DEFAULT false, ModifiedBy integer, IsDeleted boolean NOT NULL DEFAULT false);
 CREATE TABLE IF NOT EXISTS ClientArchitecturalTypeOverrides (OverrideID serial PRIMARY KEY, ProcessID integer, ClientID integer, TypeID integer,
   Excluded boolean NOT NULL DEFAULT false, IsDeleted boolean NOT NULL DEFAULT false);
+
+-- Whether an association uses a knowledge-base category (AssignType 0) or item (1) (frmKBSettings); no row: it does.
+CREATE TABLE IF NOT EXISTS ClientKBAssignments (ClientID integer NOT NULL, AssignType integer NOT NULL, AssignID integer NOT NULL,
+  Assigned boolean NOT NULL DEFAULT true);

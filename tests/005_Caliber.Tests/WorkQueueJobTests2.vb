@@ -171,7 +171,6 @@ Public Class WorkQueueJobTests2
         Dim v As New Common_Objects.Violation() With {.ViolationNumber = number, .ClientID = 1, .GroupID = 1, .UnitID = 1, .UnitAccountID = 1,
             .ViolationDate = Today, .Description = "Trash cans left out", .Status = AlmeVo.Enums.ViolationStatuses.Open,
             .MonitoredReasonID = Scalar("EXEC addviolationmonitoredreason 'Owner notified', 1")} ' SaveViolation takes the reason without a default
-
         Assert.True(v.Save(er), er)
         Dim listed = Function(open As Integer, closed As Integer)
                          Dim ds As New DataSet
@@ -182,5 +181,23 @@ Public Class WorkQueueJobTests2
         Assert.Equal("Open", row("StatusText"))
         Assert.Equal(1, CInt(row("UnitID")))
         Assert.Empty(listed(0, 1))
+    End Sub
+
+    ' The knowledge base an association uses (frmKBSettings, frmViolation): an item unchecked for
+    ' one association is no longer assigned to it, and still is to another.
+    <Fact>
+    Public Sub AKnowledgeBaseItemUncheckedForAnAssociation_IsNotAssignedToIt()
+        Dim er As String = ""
+        Assert.True(mDB.Data.ExecuteSQL("EXEC KBClientAssignItem 0, 2, 1", er), er)
+        Dim assigned = Function(client As Integer)
+                           Dim ds As New DataSet
+                           Assert.True(mDB.Data.SelectFill("EXEC LoadClientKBItems 1, " & client, "KBI", ds, er), er)
+                           Return ds.Tables("KBI").Rows.Cast(Of DataRow).Where(Function(r) CBool(r("Assigned"))).
+                               Select(Function(r) New Common_Objects.KBItem(r).ItemName).ToArray()
+                       End Function
+        Assert.Equal({"Lawn not mowed"}, assigned(1))
+        Assert.Equal({"Dead tree", "Lawn not mowed"}, assigned(2))
+        Assert.True(mDB.Data.ExecuteSQL("EXEC KBClientAssignItem 1, 2, 1", er), er)
+        Assert.Equal(2, assigned(1).Length)
     End Sub
 End Class
