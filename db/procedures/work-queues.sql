@@ -1983,7 +1983,7 @@ LANGUAGE sql STABLE AS $$ SELECT * FROM TemplateRow t WHERE t.TemplateID = $1 $$
 
 -- The violations as the viewer lists them: the home and its current owner, the knowledge-base category and item, the
 -- inspector, the latest action (its date, author and the letter template waiting to print when not printed), the next
--- action date (the latest action's manual date, else its date plus its stage's follow-up days), the next hearing, the
+-- action date (the latest action's manual date unless empty, else its date plus its stage's follow-up days), the next hearing, the
 -- item's fine, the notes, and the status text (Past Due: open and the next action date gone by).
 DROP VIEW IF EXISTS ViolationViewerRow CASCADE;
 CREATE VIEW ViolationViewerRow AS
@@ -2004,7 +2004,8 @@ CREATE VIEW ViolationViewerRow AS
       v.RequiredAction, v.Description, v.ViolationDate, v.ClosedDate, v.Status, v.Print, v.MonitoredReasonID, mr.Reason::varchar AS MonitoredReason,
       la.ActionDate AS LastVActionDate, la.Author::varchar AS LastVActionPerson, la.StageID,
       CASE WHEN la.Printed THEN NULL ELSE la.TemplateName END::varchar AS TemplateName,
-      coalesce(la.ManualNextActionDate, la.ActionDate + make_interval(days => coalesce(st.FollowUpDays, 0)), v.ViolationDate) AS NextActionDate,
+      coalesce(CASE WHEN la.ManualNextActionDate > '1901-01-01' THEN la.ManualNextActionDate END,
+               la.ActionDate + make_interval(days => coalesce(st.FollowUpDays, 0)), v.ViolationDate) AS NextActionDate,
       (SELECT min(h.HearingDate) FROM Hearings h WHERE h.ViolationID = v.ViolationID AND NOT h.IsDeleted AND h.HearingDate >= now()::date) AS HearingDate,
       i.FineAmount AS NextFineAmount,
       (SELECT n.Note::text FROM Notes n WHERE n.RefType = 5 AND n.RefID = v.ViolationID AND NOT n.IsDeleted ORDER BY n.NoteDate DESC, n.NoteID DESC LIMIT 1) AS MostRecentNote,
@@ -2105,3 +2106,114 @@ LANGUAGE sql STABLE AS $$
   FROM PrintedDocuments p LEFT JOIN Templates t ON t.TemplateID = p.TemplateID
   WHERE p.RefType = $1 AND p.RefID = $2 AND NOT coalesce(p.IsDeleted, false) ORDER BY 4, p.PDocID
 $$;
+
+-- ===== Maintenance (frmDXMaintenanceViewer, frmProblem, the maintenance company's lists) =====
+
+-- frmDXMaintenanceViewer: "... INNER JOIN udfGetMaintCompanyInvoicedValue() mdi ON p.ProblemID = mdi.ProblemID" -> for each work order,
+-- whether the maintenance company has invoiced it (an invoice, or a time/material entry marked invoiced).
+CREATE OR REPLACE FUNCTION udfGetMaintCompanyInvoicedValue() RETURNS TABLE (ProblemID integer, Invoiced boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT p.ProblemID, EXISTS (SELECT 1 FROM MaintenanceCompanyInvoices i WHERE i.ProblemID = p.ProblemID AND NOT coalesce(i.IsDeleted, false))
+    OR EXISTS (SELECT 1 FROM TimeMaterialEntries t WHERE t.ProblemID = p.ProblemID AND coalesce(t.Invoiced, false) AND NOT coalesce(t.IsDeleted, false))
+  FROM MaintenanceProblems p
+$$;
+
+-- The work orders as the maintenance viewer lists them (RefType 3: a home, 4: a common area): the place, the home's owner, the
+-- knowledge-base category and item, inspector, vendor and assignee, the latest action (its date and the letter template
+-- waiting to print when not printed), the next action date (the latest action's deadline, else the work order's; the
+-- program's empty date, before 1901, is none), notes,
+-- whether it is invoiced, and the status text (Past Due: open and the deadline gone by).
+DROP VIEW IF EXISTS ProblemViewerRow CASCADE;
+CREATE VIEW ProblemViewerRow AS
+  SELECT y.*, CASE WHEN y.Status = 0 AND y.NextActionDate < now()::date THEN 'Past Due' WHEN y.Status = 0 THEN 'Open' WHEN y.Status = 1 THEN 'Closed'
+                   WHEN y.Status = 2 THEN 'Monitored' WHEN y.Status = 3 THEN 'Service Request' ELSE 'Completed' END::varchar AS StatusText,
+    to_char(y.NextActionDate, 'MM/DD/YYYY') AS NextActionDateString, to_char(y.DeadlineDate, 'MM/DD/YYYY') AS DeadlineDateString
+  FROM (
+    SELECT false AS colPrint, p.ProblemID, p.WorkOrderNumber::varchar AS WorkOrderNumber, p.ClientID, c.ClientName::varchar AS ClientName, p.GroupID,
+      g.GroupName::varchar AS GroupName, p.RefType, p.RefID, CASE WHEN p.RefType = 3 THEN p.RefID END AS UnitID,
+      CASE WHEN p.RefType = 4 THEN ca.Name END::varchar AS CommonArea, u.Address1::varchar AS Address, u.Address1::varchar AS UnitAddress, u.LotNumber,
+      u.UnitNumber::varchar AS UnitNumber, u.DriveOrder,
+      (SELECT ct.DisplayName::varchar FROM UnitAccounts ua JOIN LinkContactToUnitAccount l ON l.UnitAccountID = ua.UnitAccountID JOIN Contacts ct ON ct.ContactID = l.ContactID
+       WHERE p.RefType = 3 AND ua.UnitID = p.RefID AND NOT ua.IsDeleted ORDER BY ua.IsCurrent DESC, l.IsPrimary DESC LIMIT 1) AS DisplayName,
+      p.KBCatID, k.CategoryName::varchar AS CategoryName, p.KBItemID, i.ItemName::varchar AS ItemName, k.CategoryName::varchar AS MaintenanceType,
+      p.InspectorID, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, ''))::varchar AS Inspector, p.VendorID,
+      coalesce(v.CompanyName, v.VendorName)::varchar AS Vendor, p.AssignedTo, trim(coalesce(a.FirstName, '') || ' ' || coalesce(a.LastName, ''))::varchar AS AssignedToName,
+      p.RequestedBy, p.RequestedBy::varchar AS colRequestedByString, p.Description, p.ProblemDate, p.ProblemDate AS ViolationDate,
+      CASE WHEN p.DeadlineDate > '1901-01-01' THEN p.DeadlineDate END AS DeadlineDate,
+      p.Status, p.Print, la.ActionDate AS LastVActionDate, CASE WHEN la.Printed THEN NULL ELSE coalesce(la.TemplateName, p.PrintTemplateName) END::varchar AS TemplateName,
+      coalesce(CASE WHEN la.DeadlineDate > '1901-01-01' THEN la.DeadlineDate END, CASE WHEN p.DeadlineDate > '1901-01-01' THEN p.DeadlineDate END,
+               p.ProblemDate) AS NextActionDate,
+      (SELECT n.Note::text FROM Notes n WHERE n.RefType = 6 AND n.RefID = p.ProblemID AND NOT n.IsDeleted ORDER BY n.NoteDate DESC, n.NoteID DESC LIMIT 1) AS MostRecentNote,
+      (SELECT string_agg(n.Note::text, E'\n' ORDER BY n.NoteDate, n.NoteID) FROM Notes n WHERE n.RefType = 6 AND n.RefID = p.ProblemID AND NOT n.IsDeleted) AS AllNotes,
+      iv.Invoiced, c.InActive AS ClientInactive, c.DivisionID, p.IsDeleted,
+      (SELECT max(x.ActionDate) FROM ProblemActions x WHERE x.ProblemID = p.ProblemID AND NOT x.IsDeleted AND x.ActionType = 1) AS ClosedDate
+    FROM MaintenanceProblems p
+      LEFT JOIN Clients c ON c.ClientID = p.ClientID LEFT JOIN Groups g ON g.GroupID = p.GroupID
+      LEFT JOIN Units u ON p.RefType = 3 AND u.UnitID = p.RefID LEFT JOIN CommonAreas ca ON p.RefType = 4 AND ca.CommonAreaID = p.RefID
+      LEFT JOIN KBCategories k ON k.KBCatID = p.KBCatID LEFT JOIN KBItems i ON i.KBItemID = p.KBItemID
+      LEFT JOIN Employees e ON e.EmployeeID = p.InspectorID LEFT JOIN Employees a ON a.EmployeeID = p.AssignedTo LEFT JOIN Vendors v ON v.VendorID = p.VendorID
+      LEFT JOIN udfGetMaintCompanyInvoicedValue() iv ON iv.ProblemID = p.ProblemID
+      LEFT JOIN LATERAL (SELECT x.* FROM ProblemActions x WHERE x.ProblemID = p.ProblemID AND NOT x.IsDeleted ORDER BY x.ActionDate DESC, x.PActionID DESC LIMIT 1) la ON true
+  ) y;
+
+-- frmDXMaintenanceViewer: "EXEC LoadProblems <level: 3 home, 4 common area, 0 any>, <its ID>, <GroupID>, <ClientID>, <DivisionID>, <all>,
+-- <awaiting printing>, <open>, <past due>, <monitored>, <service requests>, <closed> (1/0), <all dates>, <from>, <to>, <InspectorID>,
+-- <KBCatID>, <KBItemID>, <VendorID>, <invoiced: 0 any, 1 yes, 2 no>, <AssignedTo>, <dates are the closing date>, <UserID>,
+-- <show inactive associations>" -> the work orders of the scope (0: any) in the chosen statuses and dates; the inspector
+-- filters only when it is not the viewing user (the viewer sends the user for "any inspector").
+CREATE OR REPLACE FUNCTION LoadProblems(p_Level integer, p_RefID integer, p_GroupID integer, p_ClientID integer, p_DivisionID integer, p_All integer,
+  p_AwaitingPrinting integer, p_Open integer, p_PastDue integer, p_Monitored integer, p_ServiceRequests integer, p_Closed integer, p_AllDates integer,
+  p_DateStart timestamp, p_DateEnd timestamp, p_InspectorID integer, p_KBCatID integer, p_KBItemID integer, p_VendorID integer, p_Invoiced integer,
+  p_AssignedTo integer, p_ByClosedDate integer, p_UserID integer, p_ShowInactiveClients integer)
+RETURNS SETOF ProblemViewerRow
+LANGUAGE sql STABLE AS $$
+  SELECT r.* FROM ProblemViewerRow r
+  WHERE NOT r.IsDeleted
+    AND (coalesce($1, 0) = 0 OR (r.RefType = $1 AND (coalesce($2, 0) = 0 OR r.RefID = $2)))
+    AND (coalesce($3, 0) = 0 OR r.GroupID = $3) AND (coalesce($4, 0) = 0 OR r.ClientID = $4) AND (coalesce($5, 0) = 0 OR r.DivisionID = $5)
+    AND (coalesce($24, 0) <> 0 OR NOT coalesce(r.ClientInactive, false))
+    AND (coalesce($6, 0) <> 0
+         OR (coalesce($7, 0) <> 0 AND r.TemplateName IS NOT NULL AND r.Print)
+         OR (coalesce($8, 0) <> 0 AND r.StatusText = 'Open') OR (coalesce($9, 0) <> 0 AND r.StatusText = 'Past Due')
+         OR (coalesce($10, 0) <> 0 AND r.Status = 2) OR (coalesce($11, 0) <> 0 AND r.Status = 3) OR (coalesce($12, 0) <> 0 AND r.Status = 1))
+    AND (coalesce($13, 1) <> 0 OR CASE WHEN coalesce($22, 0) <> 0 THEN r.ClosedDate ELSE r.ProblemDate END
+                                  BETWEEN coalesce($14, '-infinity') AND coalesce($15, 'infinity'))
+    AND (coalesce($16, 0) = 0 OR $16 = $23 OR r.InspectorID = $16)
+    AND (coalesce($17, 0) = 0 OR r.KBCatID = $17) AND (coalesce($18, 0) = 0 OR r.KBItemID = $18) AND (coalesce($19, 0) = 0 OR r.VendorID = $19)
+    AND (coalesce($20, 0) = 0 OR ($20 = 1 AND coalesce(r.Invoiced, false)) OR ($20 = 2 AND NOT coalesce(r.Invoiced, false)))
+    AND (coalesce($21, 0) = 0 OR r.AssignedTo = $21)
+  ORDER BY r.ProblemDate DESC
+$$;
+
+-- frmProblem: "EXEC [LoadCommonArea] <CommonAreaID>" -> the common area.
+CREATE OR REPLACE FUNCTION LoadCommonArea(p_CommonAreaID integer) RETURNS SETOF CommonAreas
+LANGUAGE sql STABLE AS $$ SELECT * FROM CommonAreas c WHERE c.CommonAreaID = $1 $$;
+
+-- frmProblem (a rental group's home): "EXEC [GetUnitAccountForRentalGroup] <GroupID>" -> the group's account (the current one first).
+CREATE OR REPLACE FUNCTION GetUnitAccountForRentalGroup(p_GroupID integer) RETURNS SETOF UnitAccountDetail
+LANGUAGE sql STABLE AS $$
+  SELECT d.* FROM UnitAccountDetail d JOIN Units u ON u.UnitID = d.UnitID
+  WHERE u.GroupID = $1 AND NOT d.IsDeleted ORDER BY d.IsCurrent DESC, d.UnitAccountID
+$$;
+
+-- frmProblem: "EXEC LoadTimeMaterialsEntries <ProblemID>" -> the work order's time and material entries with their category.
+CREATE OR REPLACE FUNCTION LoadTimeMaterialsEntries(p_ProblemID integer)
+RETURNS TABLE (TMID integer, ProblemID integer, Type integer, RefID integer, PartNumber varchar, Name varchar, Description text, Quantity numeric,
+  UnitCost numeric, SalesTax numeric, TotalCost numeric, Date timestamp, Location varchar, CategoryID integer, Category varchar, Invoiced boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT t.TMID, t.ProblemID, t.Type, t.RefID, t.PartNumber::varchar, t.Name::varchar, t.Description::text, t.Quantity::numeric, t.UnitCost::numeric,
+    t.SalesTax::numeric, t.TotalCost::numeric, t.Date::timestamp, t.Location::varchar, t.CategoryID, c.Category::varchar, coalesce(t.Invoiced, false)
+  FROM TimeMaterialEntries t LEFT JOIN MaintenanceCategories c ON c.CategoryID = t.CategoryID
+  WHERE t.ProblemID = $1 AND NOT coalesce(t.IsDeleted, false) ORDER BY t.Date, t.TMID
+$$;
+
+-- The maintenance company's lists: "EXEC LoadMaintenanceCompanyCategories" (CategoryID, Category, LineItemCode), "EXEC
+-- LoadMaintenanceCompanyLocations" (the tax locations: MLocID, Location, SalesTax), "EXEC LoadMaterials", "EXEC LoadTimeTypes".
+CREATE OR REPLACE FUNCTION LoadMaintenanceCompanyCategories() RETURNS SETOF MaintenanceCategories
+LANGUAGE sql STABLE AS $$ SELECT * FROM MaintenanceCategories c WHERE NOT c.IsDeleted ORDER BY c.Category $$;
+CREATE OR REPLACE FUNCTION LoadMaintenanceCompanyLocations() RETURNS SETOF MaintenanceLocations
+LANGUAGE sql STABLE AS $$ SELECT * FROM MaintenanceLocations l WHERE NOT l.IsDeleted ORDER BY l.Location $$;
+CREATE OR REPLACE FUNCTION LoadMaterials() RETURNS SETOF Materials
+LANGUAGE sql STABLE AS $$ SELECT * FROM Materials m WHERE NOT m.IsDeleted ORDER BY m.PartNumber, m.MaterialID $$;
+CREATE OR REPLACE FUNCTION LoadTimeTypes() RETURNS SETOF TimeTypes
+LANGUAGE sql STABLE AS $$ SELECT * FROM TimeTypes t WHERE NOT t.IsDeleted ORDER BY t.Name $$;

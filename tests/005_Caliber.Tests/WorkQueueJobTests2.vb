@@ -200,4 +200,21 @@ Public Class WorkQueueJobTests2
         Assert.True(mDB.Data.ExecuteSQL("EXEC KBClientAssignItem 1, 2, 1", er), er)
         Assert.Equal(2, assigned(1).Length)
     End Sub
+
+    ' Maintenance (frmDXMaintenanceViewer): a work order saved on a home is listed by the
+    ' viewer's load for that home as Open, and not for another home.
+    <Fact>
+    Public Sub ASavedWorkOrder_IsListedByTheViewerForItsHome()
+        Dim er As String = ""
+        Dim p As New Common_Objects.MaintenanceProblem() With {.ClientID = 1, .GroupID = 1,
+            .RefType = AlmeVo.Enums.ObjectTypes.Unit, .RefID = 2, .ProblemDate = Today, .Description = "Gate hinge broken"}
+        Assert.True(p.Save(er), er)
+        Dim listed = Function(unit As Integer)
+                         Dim ds As New DataSet
+                         Assert.True(mDB.Data.SelectFill("EXEC LoadProblems 3, " & unit & ", 0, 1, 0, 0, 0, 1, 1, 0, 0, 0, 1, NULL, NULL, 1, 0, 0, 0, 0, 0, 0, 1, 0", "P", ds, er), er)
+                         Return ds.Tables("P").Select("ProblemID = " & p.ProblemID)
+                     End Function
+        Assert.Equal("Open", listed(2).Single()("StatusText"))
+        Assert.Empty(listed(3))
+    End Sub
 End Class
