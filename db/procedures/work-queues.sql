@@ -2217,3 +2217,38 @@ CREATE OR REPLACE FUNCTION LoadMaterials() RETURNS SETOF Materials
 LANGUAGE sql STABLE AS $$ SELECT * FROM Materials m WHERE NOT m.IsDeleted ORDER BY m.PartNumber, m.MaterialID $$;
 CREATE OR REPLACE FUNCTION LoadTimeTypes() RETURNS SETOF TimeTypes
 LANGUAGE sql STABLE AS $$ SELECT * FROM TimeTypes t WHERE NOT t.IsDeleted ORDER BY t.Name $$;
+
+-- frmVendors, frmMaintenanceCompany: "EXEC LoadVendorsShort <level: -1 all, 0 division, 1 association>, <its ID>" -> the vendors
+-- (assigned to the division or association).
+CREATE OR REPLACE FUNCTION LoadVendorsShort(p_Level integer, p_RefID integer)
+RETURNS TABLE (VendorID integer, CompanyName varchar, DBA varchar, Location varchar, PrimaryContactName varchar, Phone varchar, MaintenanceCompany boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT v.VendorID, v.CompanyName::varchar, v.DBA::varchar, v.Location::varchar, v.PrimaryContactName::varchar, v.Phone::varchar,
+    coalesce(v.MaintenanceCompany, false)
+  FROM Vendors v
+  WHERE NOT v.IsDeleted AND (coalesce($1, -1) = -1 OR EXISTS (SELECT 1 FROM VendorAssignments a WHERE a.VendorID = v.VendorID AND a.RefType = $1
+                                                               AND a.RefID = $2 AND NOT coalesce(a.DoNotAllow, false)))
+  ORDER BY v.CompanyName, v.Location
+$$;
+
+-- frmMaintenanceCompany: "EXEC LoadVendorsForMaintenanceCompany" -> the vendors marked as the maintenance company's.
+CREATE OR REPLACE FUNCTION LoadVendorsForMaintenanceCompany()
+RETURNS TABLE (VendorID integer, CompanyName varchar, DBA varchar, Location varchar, PrimaryContactName varchar, Phone varchar, MaintenanceCompany boolean)
+LANGUAGE sql STABLE AS $$ SELECT * FROM LoadVendorsShort(-1, 0) v WHERE v.MaintenanceCompany $$;
+
+-- frmMaintenanceCompany: "EXEC LoadVendorContacts <VendorID>" -> the vendor's contacts; "EXEC LoadVendorContactsForMaintenanceCompany
+-- <VendorID>" -> those marked as the maintenance company's staff; frmMCTime: "EXEC LoadVendorContactsForAllMaintenanceCompanies" ->
+-- the staff of every maintenance company vendor (with their hourly rate).
+CREATE OR REPLACE FUNCTION LoadVendorContacts(p_VendorID integer) RETURNS SETOF VendorContacts
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM VendorContacts c WHERE c.VendorID = $1 AND NOT coalesce(c.IsDeleted, false) ORDER BY c.IsPrimary DESC, c.Name
+$$;
+CREATE OR REPLACE FUNCTION LoadVendorContactsForMaintenanceCompany(p_VendorID integer) RETURNS SETOF VendorContacts
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM VendorContacts c WHERE c.VendorID = $1 AND coalesce(c.MaintenanceCompany, false) AND NOT coalesce(c.IsDeleted, false) ORDER BY c.Name
+$$;
+CREATE OR REPLACE FUNCTION LoadVendorContactsForAllMaintenanceCompanies() RETURNS SETOF VendorContacts
+LANGUAGE sql STABLE AS $$
+  SELECT c.* FROM VendorContacts c JOIN Vendors v ON v.VendorID = c.VendorID AND coalesce(v.MaintenanceCompany, false) AND NOT v.IsDeleted
+  WHERE coalesce(c.MaintenanceCompany, false) AND NOT coalesce(c.IsDeleted, false) ORDER BY c.Name
+$$;

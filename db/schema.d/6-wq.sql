@@ -160,3 +160,9 @@ CREATE TABLE IF NOT EXISTS ClientArchitecturalTypeOverrides (OverrideID serial P
 -- Whether an association uses a knowledge-base category (AssignType 0) or item (1) (frmKBSettings); no row: it does.
 CREATE TABLE IF NOT EXISTS ClientKBAssignments (ClientID integer NOT NULL, AssignType integer NOT NULL, AssignID integer NOT NULL,
   Assigned boolean NOT NULL DEFAULT true);
+
+-- frmMaintenanceCompany stamps the vendor contacts it marks as the maintenance company's staff.
+-- (VendorContacts stands in 9-payables-columns.sql, which loads later.)
+CREATE TABLE IF NOT EXISTS VendorContacts (VContactID serial PRIMARY KEY);
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS LastModified timestamp;
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS ModifiedBy integer;

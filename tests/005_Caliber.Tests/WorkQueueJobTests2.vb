@@ -217,4 +217,22 @@ Public Class WorkQueueJobTests2
         Assert.Equal("Open", listed(2).Single()("StatusText"))
         Assert.Empty(listed(3))
     End Sub
+
+    ' The maintenance company's vendors (frmMaintenanceCompany): a vendor the form marks as the
+    ' maintenance company's is in its list, and leaves it when unmarked.
+    <Fact>
+    Public Sub AVendorMarkedForTheMaintenanceCompany_IsInItsList()
+        Dim er As String = ""
+        Dim mark = Sub(flag As Boolean) Assert.True(mDB.Data.ExecuteSQL("UPDATE Vendors SET MaintenanceCompany = " & If(flag, 1, 0) &
+                                                                      ", LastModified = getdate(), ModifiedBy = 1 WHERE VendorID = 1", er), er)
+        Dim listed = Function()
+                         Dim ds As New DataSet
+                         Assert.True(mDB.Data.SelectFill("EXEC LoadVendorsForMaintenanceCompany", "V", ds, er), er)
+                         Return ds.Tables("V").Select("VendorID = 1").Length
+                     End Function
+        mark(True)
+        Assert.Equal(1, listed())
+        mark(False)
+        Assert.Equal(0, listed())
+    End Sub
 End Class
