@@ -2252,3 +2252,47 @@ LANGUAGE sql STABLE AS $$
   SELECT c.* FROM VendorContacts c JOIN Vendors v ON v.VendorID = c.VendorID AND coalesce(v.MaintenanceCompany, false) AND NOT v.IsDeleted
   WHERE coalesce(c.MaintenanceCompany, false) AND NOT coalesce(c.IsDeleted, false) ORDER BY c.Name
 $$;
+
+-- ===== Templates (frmTemplatesCE, frmSelectTemplate, frmSendLetter2, frmProblem) =====
+
+-- "EXEC LoadTemplatesForClient <usage (TemplateTypes; -1 all)>, <ClientID>" -> the templates of the usage the association may use (its
+-- own and those for all), each with the association's default template of the usage (DefaultTemplate: its own before the one for all).
+CREATE OR REPLACE FUNCTION LoadTemplatesForClient(p_Usage integer, p_ClientID integer)
+RETURNS TABLE (TemplateID integer, Name varchar, Type integer, Filename varchar, Version timestamp, UseAsStage boolean, DefaultFollowUpDays integer,
+  DefaultAssessFine boolean, DefaultFineAmount numeric, AssignType integer, DateCreated timestamp, CreatedBy integer, LastModified timestamp,
+  ModifiedBy integer, FileExists boolean, InMailMatrix boolean, Usage integer, IsRTF boolean, ClientID integer, DefaultTemplate integer)
+LANGUAGE sql STABLE AS $$
+  SELECT t.TemplateID, t.Name::varchar, t.Type, t.FileName::varchar, t.Version::timestamp, t.UseAsStage, t.DefaultFollowUpDays, t.DefaultAssessFine,
+    t.DefaultFineAmount::numeric, t.AssignType, t.DateCreated, t.CreatedBy, t.LastModified, t.ModifiedBy, t.FileExists, t.InMailMatrix,
+    coalesce(t.Usage, t.UsageType), t.IsRTF, t.ClientID,
+    (SELECT d.TemplateID FROM DefaultTemplates d JOIN Templates x ON x.TemplateID = d.TemplateID AND NOT x.IsDeleted
+     WHERE d.ClientID IN (0, coalesce($2, 0)) AND NOT d.IsDeleted AND coalesce(x.Usage, x.UsageType) = coalesce(t.Usage, t.UsageType)
+     ORDER BY (d.ClientID = coalesce($2, 0)) DESC, d.DefaultTemplateID DESC LIMIT 1)
+  FROM TemplateRow t
+  WHERE NOT t.IsDeleted AND (coalesce($1, -1) = -1 OR coalesce(t.Usage, t.UsageType) = $1) AND coalesce(t.ClientID, 0) IN (0, coalesce($2, 0))
+  ORDER BY t.Name
+$$;
+
+-- frmTemplatesCE (the assignment tree): "EXEC LoadChildClients <ObjectType: 0 division, else all>, <its ID>" -> the associations under
+-- it (Children: its groups and homes, GroupChildren: its groups); "EXEC LoadGroups <ObjectType: 1 association, 2 group>, <its ID>" ->
+-- the association's top groups or the group's sub-groups (Children: their sub-groups).
+CREATE OR REPLACE FUNCTION LoadChildClients(p_ObjectType integer, p_ID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, DivisionID integer, Inactive boolean, Children integer, GroupChildren integer)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName::varchar, c.DivisionID, c.InActive,
+    ((SELECT count(*) FROM Groups g WHERE g.ClientID = c.ClientID AND NOT coalesce(g.IsDeleted, false))
+     + (SELECT count(*) FROM Units u WHERE u.ClientID = c.ClientID AND NOT u.IsDeleted))::integer,
+    (SELECT count(*) FROM Groups g WHERE g.ClientID = c.ClientID AND NOT coalesce(g.IsDeleted, false))::integer
+  FROM Clients c WHERE NOT c.IsDeleted AND (coalesce($1, -1) <> 0 OR c.DivisionID = $2) ORDER BY c.ClientName
+$$;
+CREATE OR REPLACE FUNCTION LoadGroups(p_ObjectType integer, p_ID integer)
+RETURNS TABLE (GroupID integer, ID integer, ClientID integer, GroupName varchar, ParentID integer, Children integer)
+LANGUAGE sql STABLE AS $$
+  SELECT g.GroupID, g.GroupID, g.ClientID, g.GroupName::varchar, g.ParentID,
+    (SELECT count(*) FROM Groups s WHERE s.ParentID = g.GroupID AND s.ParentType = 2 AND NOT coalesce(s.IsDeleted, false))::integer
+  FROM Groups g
+  WHERE NOT coalesce(g.IsDeleted, false)
+    AND CASE WHEN $1 = 2 THEN g.ParentID = $2 AND g.ParentType = 2
+             ELSE g.ClientID = $2 AND NOT (coalesce(g.ParentType, 0) = 2 AND coalesce(g.ParentID, 0) > 0) END
+  ORDER BY g.GroupName
+$$;

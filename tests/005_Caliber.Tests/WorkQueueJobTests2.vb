@@ -235,4 +235,23 @@ Public Class WorkQueueJobTests2
         mark(False)
         Assert.Equal(0, listed())
     End Sub
+
+    ' Templates (frmSelectDefaultTemplate, frmProblem): a work order template made the
+    ' association's default is among its work order templates, marked as the default, and not
+    ' among its violation templates.
+    <Fact>
+    Public Sub ADefaultWorkOrderTemplate_IsTheAssociationsDefault()
+        Dim er As String = "", name = "Repair notice " & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim id = Scalar("EXEC savetemplate 0, '" & name & "', 0, 'repair.rtf', '2026-01-01', false, 0, false, 0, 0, true, 1, false, 1")
+        Assert.True(mDB.Data.ExecuteSQL("EXEC [SaveDefaultTemplate] 1, " & id & ", false, 1", er), er)
+        Dim forUsage = Function(usage As Integer)
+                           Dim ds As New DataSet
+                           Assert.True(mDB.Data.SelectFill("EXEC LoadTemplatesForClient " & usage & ", 1", "Tmp", ds, er), er)
+                           Return ds.Tables("Tmp").Select("TemplateID = " & id)
+                       End Function
+        Dim row = forUsage(1).Single()
+        Assert.Equal(name, New Common_Objects.Template(row, SharedObjects.Globals.gUsr).Name)
+        Assert.Equal(id, CInt(row("DefaultTemplate")))
+        Assert.Empty(forUsage(0))
+    End Sub
 End Class
