@@ -271,7 +271,7 @@ Public Class frmPDFReportViewer
 
             If bClientContacts Then
                 ds = New DataSet()
-                sSQL = "EXEC LoadEmailClientContacts " & xNullFunctions.iNull(GroupID) & ", " & xNullFunctions.bNull(bAllClientContacts) & ", " & xNullFunctions.iNull(iClientContactType) & ", " & xNullFunctions.sNull(sCCGroupName)
+                sSQL = "EXEC LoadEmailClientContacts " & xNullFunctions.iNull(GroupID) & ", " & xNullFunctions.bNull(bAllClientContacts) & ", " & xNullFunctions.iNull(iClientContactType) & ", " & xNullFunctions.sNull(sCCGroupName, 1)
                 If Globals.DT.SelectFill(sSQL, "ClientContacts", ds, sErr) Then
                     For Each dr As DataRow In ds.Tables("ClientContacts").Rows
                         arRecipients.Add(New CommonClasses.ClientContact(New CaliberData.ConnectionParameters(Globals.DT.ConnectionString,
