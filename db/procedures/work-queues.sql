@@ -2296,3 +2296,72 @@ LANGUAGE sql STABLE AS $$
              ELSE g.ClientID = $2 AND NOT (coalesce(g.ParentType, 0) = 2 AND coalesce(g.ParentID, 0) > 0) END
   ORDER BY g.GroupName
 $$;
+
+-- ===== E-mail recipients (frmSelectEmailRecipientType, the report viewer's e-mail) =====
+
+-- "EXEC LoadClientContactGroups <ClientID>, <DivisionID>" -> the association's contact groups (ClientID 0: those of the division's
+-- associations; 0 for both: all).
+CREATE OR REPLACE FUNCTION LoadClientContactGroups(p_ClientID integer, p_DivisionID integer) RETURNS TABLE (GroupID integer, ClientID integer, GroupName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT g.GroupID, g.ClientID, g.GroupName::varchar FROM ContactGroups g
+  WHERE NOT g.IsDeleted AND (CASE WHEN coalesce($1, 0) > 0 THEN g.ClientID = $1
+                                  WHEN coalesce($2, 0) > 0 THEN g.ClientID IN (SELECT c.ClientID FROM Clients c WHERE c.DivisionID = $2) ELSE true END)
+  ORDER BY g.GroupName, g.GroupID
+$$;
+
+-- frmSelectEmailRecipientType: "[LoadClientContactGroupIDs] @DivisionID, @ClientID, @GroupName" -> the contact groups of that name
+-- (of the association, or of the division's associations when ClientID is 0).
+CREATE OR REPLACE FUNCTION LoadClientContactGroupIDs(p_DivisionID integer, p_ClientID integer, p_GroupName varchar) RETURNS TABLE (GroupID integer)
+LANGUAGE sql STABLE AS $$ SELECT g.GroupID FROM LoadClientContactGroups($2, $1) g WHERE g.GroupName = $3 $$;
+
+-- The report viewer: "EXEC LoadEmailContacts <GroupID>, <owners>, <all owners>, <occupants>" -> the contacts of the group's homes'
+-- current accounts: the primary owner (all owners) and the occupants.
+CREATE OR REPLACE FUNCTION LoadEmailContacts(p_GroupID integer, p_Owners boolean, p_AllOwners boolean, p_Occupants boolean)
+RETURNS SETOF UnitAccountContactDetail
+LANGUAGE sql STABLE AS $$
+  SELECT c.* FROM UnitAccountContactDetail c JOIN UnitAccounts ua ON ua.UnitAccountID = c.LinkUnitAccountID AND ua.IsCurrent AND NOT ua.IsDeleted
+    JOIN Units u ON u.UnitID = ua.UnitID
+  WHERE u.GroupID = $1 AND NOT c.IsDeleted
+    AND ((coalesce($2, false) AND (c.IsPrimary OR (coalesce($3, false) AND c.IsOwner))) OR (coalesce($4, false) AND c.IsOccupant))
+  ORDER BY u.UnitID, c.ContactID
+$$;
+
+-- The report viewer: "EXEC LoadEmailClientContacts <GroupID>, <all>, <contact type (RefType)>, <contact group name or NULL>" -> the
+-- contacts of the group's association: all, or those of the type, or those in the named contact group.
+CREATE OR REPLACE FUNCTION LoadEmailClientContacts(p_GroupID integer, p_All boolean, p_RefType integer, p_GroupName varchar)
+RETURNS SETOF ClientContacts
+LANGUAGE sql STABLE AS $$
+  SELECT cc.* FROM ClientContacts cc
+  WHERE cc.ClientID = (SELECT g.ClientID FROM Groups g WHERE g.GroupID = $1) AND NOT coalesce(cc.IsDeleted, false)
+    AND (coalesce($2, false)
+         OR (coalesce($4, '') <> '' AND cc.ClientContactID IN (SELECT l.ContactID FROM LinkContactToContactGroup l JOIN ContactGroups cg ON cg.GroupID = l.ContactGroupID
+                                                             WHERE cg.GroupName = $4 AND cg.ClientID = cc.ClientID AND NOT cg.IsDeleted AND NOT l.IsDeleted))
+         OR (coalesce($4, '') = '' AND cc.RefType = $3))
+  ORDER BY cc.Name
+$$;
+
+-- ucDXEmail: "[GetContactFieldCodeHelperInfoByContactID] @ContactID" -> the merge fields of an e-mail to the homeowner: the
+-- association's name, its manager and the contact's name.
+CREATE OR REPLACE FUNCTION GetContactFieldCodeHelperInfoByContactID(p_ContactID integer) RETURNS TABLE (ClientName text, Manager text, Name text)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(c.ClientName, '')::text, coalesce(trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')), '')::text,
+    coalesce(ct.DisplayName, trim(coalesce(ct.FirstName, '') || ' ' || coalesce(ct.LastName, '')))::text
+  FROM Contacts ct
+    LEFT JOIN Clients c ON c.ClientID = coalesce(nullif(ct.ClientID, 0), (SELECT ua.ClientID FROM LinkContactToUnitAccount l JOIN UnitAccounts ua ON ua.UnitAccountID = l.UnitAccountID
+                                                                      WHERE l.ContactID = ct.ContactID ORDER BY ua.IsCurrent DESC LIMIT 1))
+    LEFT JOIN Employees e ON e.EmployeeID = c.ManagerID
+  WHERE ct.ContactID = $1
+$$;
+
+-- frmEmailReports: "[LoadEmailReports] @ReportType" -> the reports of sent e-mail of the kind (newest first); EmailAlertReportHelper:
+-- "[LoadEmailReportDataByID] @ReportID" -> one report's page and its lists of sent and failed addresses.
+CREATE OR REPLACE FUNCTION LoadEmailReports(p_ReportType integer)
+RETURNS TABLE (ReportID integer, ReportType integer, HasSuccessful boolean, HasFailures boolean, HTML text, JsonSuccessful text, JsonFailure text,
+  AlertID integer, Subject text, CampaignID text, CampaignIdInHeader boolean, DateCreated timestamp, "User" text)
+LANGUAGE sql STABLE AS $$
+  SELECT r.ReportID, r.ReportType, coalesce(r.HasSuccess, false), coalesce(r.HasFailure, false), r.HTML, r.JsonSuccessful, r.JsonFailure, r.AlertID,
+    r.Subject, r.CampaignID, coalesce(r.CampaignIdInHeader, false), r.DateCreated, ''::text
+  FROM EmailReports r WHERE r.ReportType = $1 AND NOT r.IsDeleted ORDER BY r.DateCreated DESC, r.ReportID DESC
+$$;
+CREATE OR REPLACE FUNCTION LoadEmailReportDataByID(p_ReportID integer) RETURNS TABLE (ReportID integer, HTML text, JsonSuccessful text, JsonFailure text)
+LANGUAGE sql STABLE AS $$ SELECT r.ReportID, r.HTML, r.JsonSuccessful, r.JsonFailure FROM EmailReports r WHERE r.ReportID = $1 $$;

@@ -166,3 +166,6 @@ CREATE TABLE IF NOT EXISTS ClientKBAssignments (ClientID integer NOT NULL, Assig
 CREATE TABLE IF NOT EXISTS VendorContacts (VContactID serial PRIMARY KEY);
 ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS LastModified timestamp;
 ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS ModifiedBy integer;
+
+-- When an e-mail report was made (frmEmailReports lists them by date).
+ALTER TABLE EmailReports ADD COLUMN IF NOT EXISTS DateCreated timestamp DEFAULT LOCALTIMESTAMP;

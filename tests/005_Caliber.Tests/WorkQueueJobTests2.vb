@@ -254,4 +254,20 @@ Public Class WorkQueueJobTests2
         Assert.Equal(id, CInt(row("DefaultTemplate")))
         Assert.Empty(forUsage(0))
     End Sub
+
+    ' E-mail reports (042 frmEmailReports, the bounce report): a report of sent statements is among
+    ' the statement reports and its page reads back through its own load.
+    <Fact>
+    Public Sub ASavedEmailReport_IsListedAndReadBack()
+        Dim er As String = "", subject = "Statements " & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim cp As New CaliberData.ConnectionParameters(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, SharedObjects.Globals.gUsr)
+        Dim r As New CommonClasses.EmailAlertReportHelper(AlmeVo.Enums.EmailReportTypes.StatementEmails, True, True, "[]", "[]", 0, subject, "", False, "<p>3 sent</p>", "")
+        Assert.True(r.Save(cp, er), er)
+        Dim ds As New DataSet
+        Assert.True(mDB.Data.SelectFill("EXEC [LoadEmailReports] 1", "Reports", ds, er), er)
+        Dim listed = ds.Tables("Reports").Rows.Cast(Of DataRow).Select(Function(d) New CommonClasses.EmailAlertReportHelper(d)).Single(Function(x) x.Subject = subject)
+        listed.HTML = Nothing
+        listed.LoadReportData(cp)
+        Assert.Equal("<p>3 sent</p>", listed.HTML)
+    End Sub
 End Class
