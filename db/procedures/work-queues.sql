@@ -2365,3 +2365,47 @@ LANGUAGE sql STABLE AS $$
 $$;
 CREATE OR REPLACE FUNCTION LoadEmailReportDataByID(p_ReportID integer) RETURNS TABLE (ReportID integer, HTML text, JsonSuccessful text, JsonFailure text)
 LANGUAGE sql STABLE AS $$ SELECT r.ReportID, r.HTML, r.JsonSuccessful, r.JsonFailure FROM EmailReports r WHERE r.ReportID = $1 $$;
+
+-- ===== A violation action's fine (frmViolation; the action's RefType 1 names the fine, RefID its FineID) =====
+
+-- "[CheckFineForViolationActionID] @ViolationActionID" -> how many fines the action assessed (scalar).
+CREATE OR REPLACE FUNCTION CheckFineForViolationActionID(p_ViolationActionID integer) RETURNS TABLE (FineCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT count(*)::integer FROM ViolationActions a JOIN Fines f ON f.FineID = a.RefID AND NOT f.IsDeleted
+  WHERE a.VActionID = $1 AND a.RefType = 1
+$$;
+
+-- "EXEC GetARTransactionFromViolationActionIDWithFine <VActionID>" -> the AR transaction that charged the action's fine.
+CREATE OR REPLACE FUNCTION GetARTransactionFromViolationActionIDWithFine(p_VActionID integer) RETURNS SETOF ARTransactionDetail
+LANGUAGE sql STABLE AS $$
+  SELECT t.* FROM ViolationActions a JOIN Fines f ON f.FineID = a.RefID AND NOT f.IsDeleted JOIN ARTransactionDetail t ON t.ARTransactionID = f.ARTransID
+  WHERE a.VActionID = $1 AND a.RefType = 1
+$$;
+
+-- "EXEC DeleteFineFromViolationActionID <VActionID>, <UserID>" drops the action's fine (its transaction has been reversed).
+CREATE OR REPLACE FUNCTION DeleteFineFromViolationActionID(p_VActionID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Fines SET IsDeleted = true WHERE FineID IN (SELECT a.RefID FROM ViolationActions a WHERE a.VActionID = $1 AND a.RefType = 1)
+$$;
+
+-- frmInspections: "EXEC LoadInspections <GroupID>" -> the group's inspections with the inspector's name (a proxy is not kept).
+CREATE OR REPLACE FUNCTION LoadInspections(p_GroupID integer)
+RETURNS TABLE (InspectionID integer, InspectionDate timestamp, GroupID integer, InspectedBy integer, Inspector text, Notes text, Proxy varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT i.InspectionID, i.InspectionDate, i.GroupID, i.InspectedBy, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')), i.Notes, NULL::varchar
+  FROM Inspections i LEFT JOIN Employees e ON e.EmployeeID = i.InspectedBy
+  WHERE i.GroupID = $1 AND NOT i.IsDeleted ORDER BY i.InspectionDate DESC, i.InspectionID DESC
+$$;
+
+-- frmTimeEntries: "[TT_GetTimeEntries]" -> the time entries not deleted, newest first, under the grid's column names, kept in
+-- their case (the form matches them case-sensitively; the time as hh:mm:ss of its seconds).
+CREATE OR REPLACE FUNCTION TT_GetTimeEntries()
+RETURNS TABLE ("TimeID" integer, "ClientID" integer, "Client" varchar, "TimeSpan" integer, "Entry Date" timestamp, "Time (hh:mm:ss)" text,
+  "Description" text, "IsBillable" boolean, "Rate" integer, "Status" varchar, "TimeTypeID" integer, "Employee" text, "EmployeeID" integer)
+LANGUAGE sql STABLE AS $$
+  SELECT t.TimeID, t.ClientID, c.ClientName::varchar, t.TimeSpan, t.EntryDate,
+    to_char(make_interval(secs => coalesce(t.TimeSpan, 0)), 'HH24:MI:SS'), t.Description, coalesce(t.IsBillable, false), t.Rate, t.Status::varchar,
+    t.TimeTypeID, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')), t.WorkUserID
+  FROM TimeEntries t LEFT JOIN Clients c ON c.ClientID = t.ClientID LEFT JOIN Employees e ON e.EmployeeID = t.WorkUserID
+  WHERE NOT coalesce(t.IsDeleted, false) ORDER BY t.EntryDate DESC, t.TimeID DESC
+$$;

@@ -270,4 +270,21 @@ Public Class WorkQueueJobTests2
         listed.LoadReportData(cp)
         Assert.Equal("<p>3 sent</p>", listed.HTML)
     End Sub
+
+    ' Time tracking (frmTimeEntries): a saved time entry is listed by the work log under the
+    ' grid's column names and reads back into a time entry.
+    <Fact>
+    Public Sub ASavedTimeEntry_IsListedInTheWorkLog()
+        Dim er As New Text.StringBuilder(), msg As String = "", text = "Board meeting " & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim t As New MCBClasses.TimeTracking.TimeEntry() With {.ClientID = 1, .TimeSpan = 3725, .EntryDate = Today, .WorkUserID = 1,
+            .Description = text, .IsBillable = True, .Status = "Open"}
+        Assert.True(t.Save(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, SharedObjects.Globals.gUsr, er), er.ToString())
+        Dim ds As New DataSet
+        Assert.True(mDB.Data.ExecuteSPFill("[TT_GetTimeEntries]", "TE", ds, msg), msg)
+        Dim row = ds.Tables("TE").Rows.Cast(Of DataRow).Single(Function(r) CStr(r("Description")) = text)
+        Assert.Equal("01:02:05", row("Time (hh:mm:ss)"))
+        Assert.Contains("IsBillable", ds.Tables("TE").Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName))
+        Dim back As New MCBClasses.TimeTracking.TimeEntry(row)
+        Assert.Equal({"Willow Creek HOA", "Open"}, {back.ClientName, back.Status})
+    End Sub
 End Class
