@@ -2409,3 +2409,74 @@ LANGUAGE sql STABLE AS $$
   FROM TimeEntries t LEFT JOIN Clients c ON c.ClientID = t.ClientID LEFT JOIN Employees e ON e.EmployeeID = t.WorkUserID
   WHERE NOT coalesce(t.IsDeleted, false) ORDER BY t.EntryDate DESC, t.TimeID DESC
 $$;
+
+-- ===== A work order's invoice lines (frmProblem) =====
+
+-- "EXEC GetVendorCodeDetails '<code>', <VendorID>, <ClientID>" -> the expense account and cost center the association books the
+-- vendor's line item code to; "[SaveVendorCodeDetails] @VendorID, @ClientID, @Code, @Description, @ExpenseGLAccountID, @CostCenterID,
+-- @UserID" keeps them.
+CREATE OR REPLACE FUNCTION GetVendorCodeDetails(p_Code varchar, p_VendorID integer, p_ClientID integer)
+RETURNS TABLE (VendorCodeID integer, Description varchar, CostCenterID integer, ExpenseGLAccountID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT d.VendorCodeID, d.Description, d.CostCenterID, d.ExpenseGLAccountID FROM VendorCodeDetails d
+  WHERE d.Code = $1 AND d.VendorID = $2 AND d.ClientID = $3 ORDER BY d.VendorCodeID DESC LIMIT 1
+$$;
+CREATE OR REPLACE FUNCTION SaveVendorCodeDetails(p_VendorID integer, p_ClientID integer, p_Code varchar, p_Description varchar,
+  p_ExpenseGLAccountID integer, p_CostCenterID integer, p_UserID integer) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE VendorCodeDetails SET Description = p_Description, ExpenseGLAccountID = p_ExpenseGLAccountID, CostCenterID = p_CostCenterID,
+    ModifiedBy = p_UserID WHERE VendorID = p_VendorID AND ClientID = p_ClientID AND Code = p_Code;
+  IF NOT FOUND THEN
+    INSERT INTO VendorCodeDetails (VendorID, ClientID, Code, Description, ExpenseGLAccountID, CostCenterID, ModifiedBy)
+    VALUES (p_VendorID, p_ClientID, p_Code, p_Description, p_ExpenseGLAccountID, p_CostCenterID, p_UserID);
+  END IF;
+END $$;
+
+-- "LoadInvoiceExpenseGLAccounts" @ClientID -> the association's expense accounts to pick from (AccountID, AccountDisplayName).
+CREATE OR REPLACE FUNCTION LoadInvoiceExpenseGLAccounts(p_ClientID integer) RETURNS TABLE (AccountID integer, AccountDisplayName text, BankID integer)
+LANGUAGE sql STABLE AS $$ SELECT a.AccountID, a.DisplayName, a.BankID FROM ap_glaccounts($1, 1) a $$;
+
+-- ===== A knowledge-base item's and an association's own notification settings (frmKBOverride, frmViewNP) =====
+
+-- frmKBOverride: "EXEC LoadKBItemOverride <ClientID>, <KBItemID>" -> the association's own settings of the item.
+CREATE OR REPLACE FUNCTION LoadKBItemOverride(p_ClientID integer, p_KBItemID integer) RETURNS SETOF KBItemOverrides
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM KBItemOverrides o WHERE o.ClientID = $1 AND o.KBItemID = $2 AND NOT o.IsDeleted ORDER BY o.ID DESC
+$$;
+
+-- frmKBOverride: "EXEC LoadKBItemProcessOverrides <ClientID>, <KBItemID>" -> the item's own steps in the association's process, with
+-- the letter template's Name.
+CREATE OR REPLACE FUNCTION LoadKBItemProcessOverrides(p_ClientID integer, p_KBItemID integer)
+RETURNS TABLE (ID integer, ClientID integer, KBItemID integer, StageID integer, ActionType integer, Action varchar, InsertWhere integer, TemplateID integer,
+  FollowUpDays integer, FineAmount varchar, AssessFine boolean, Name varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT o.ID, o.ClientID, o.KBItemID, o.StageID, o.ActionType, o.Action::varchar, o.InsertWhere, o.TemplateID, o.FollowUpDays, o.FineAmount::varchar,
+    coalesce(o.AssessFine, false), t.Name::varchar
+  FROM KBItemProcessOverrides o LEFT JOIN Templates t ON t.TemplateID = o.TemplateID
+  WHERE o.ClientID = $1 AND o.KBItemID = $2 AND NOT o.IsDeleted ORDER BY o.ID
+$$;
+
+-- frmKBOverride: "EXEC LoadClientStagesWithOverrides <ClientID>, <ProcessID>" -> the process's stages with the association's own
+-- follow-up days, fine and assess-fine choice where it has them.
+CREATE OR REPLACE FUNCTION LoadClientStagesWithOverrides(p_ClientID integer, p_ProcessID integer)
+RETURNS TABLE (StageID integer, ProcessID integer, ProcessName varchar, ProcessType integer, IsDefaultProcess boolean, SendLetter boolean, TemplateID integer,
+  TemplateName varchar, AssessFine boolean, FineAmount varchar, FollowUpDays integer, SendOnClose boolean, DisplayOrder integer, AllowUserOverride boolean,
+  AutoAssessFine boolean, AutoAssessNum integer, AutoAssessFreq integer)
+LANGUAGE sql STABLE AS $$
+  SELECT s.StageID, s.ProcessID, p.ProcessName::varchar, p.ProcessType, coalesce(p.IsDefaultProcess, false), s.SendLetter, s.TemplateID, t.Name::varchar,
+    coalesce(o.AssessFine, s.AssessFine), coalesce(o.FineAmount, s.FineAmount)::varchar, coalesce(o.FollowUpDays, s.FollowUpDays), s.SendOnClose,
+    s.DisplayOrder, s.AllowUserOverride, s.AutoAssessFine, s.AutoAssessNum, s.AutoAssessFreq
+  FROM NotificationStages s JOIN NotificationProcesses p ON p.ProcessID = s.ProcessID LEFT JOIN Templates t ON t.TemplateID = s.TemplateID
+    LEFT JOIN ClientStageOverrides o ON o.StageID = s.StageID AND o.ClientID = $1
+  WHERE s.ProcessID = $2 AND NOT s.IsDeleted ORDER BY s.DisplayOrder, s.StageID
+$$;
+
+-- frmViewNP: "EXEC SaveClientStageOverrides <ClientID>, <StageID>, <follow-up days>, '<fine amount>', <assess fine 1/0>" keeps the
+-- association's own settings of the stage.
+CREATE OR REPLACE FUNCTION SaveClientStageOverrides(p_ClientID integer, p_StageID integer, p_FollowUpDays integer, p_FineAmount varchar,
+  p_AssessFine integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM ClientStageOverrides WHERE ClientID = $1 AND StageID = $2;
+  INSERT INTO ClientStageOverrides (ClientID, StageID, FollowUpDays, FineAmount, AssessFine) VALUES ($1, $2, coalesce($3, 0), $4, coalesce($5, 0) <> 0);
+$$;

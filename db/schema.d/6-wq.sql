@@ -169,3 +169,7 @@ ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS ModifiedBy integer;
 
 -- When an e-mail report was made (frmEmailReports lists them by date).
 ALTER TABLE EmailReports ADD COLUMN IF NOT EXISTS DateCreated timestamp DEFAULT LOCALTIMESTAMP;
+
+-- The expense account (and cost center) an association books a maintenance company's line item code to (frmProblem's invoice).
+CREATE TABLE IF NOT EXISTS VendorCodeDetails (VendorCodeID serial PRIMARY KEY, VendorID integer, ClientID integer, Code varchar(50),
+  Description varchar(200), ExpenseGLAccountID integer, CostCenterID integer, ModifiedBy integer);
