@@ -2480,3 +2480,55 @@ LANGUAGE sql AS $$
   DELETE FROM ClientStageOverrides WHERE ClientID = $1 AND StageID = $2;
   INSERT INTO ClientStageOverrides (ClientID, StageID, FollowUpDays, FineAmount, AssessFine) VALUES ($1, $2, coalesce($3, 0), $4, coalesce($5, 0) <> 0);
 $$;
+
+-- NPSettings (mass advance of violations): "[GetNPSettingsForViolationMassAdvance] @ClientID, @GroupID, @KBItemID" -> the association's
+-- and group's names, whether the item's process (its override, else the association's compliance process) assesses fines, and
+-- the association's compliance cost center, posting code and transaction account with the group's cost center.
+CREATE OR REPLACE FUNCTION GetNPSettingsForViolationMassAdvance(p_ClientID integer, p_GroupID integer, p_KBItemID integer)
+RETURNS TABLE (XXClientName varchar, XXGroupName varchar, XXHasFines boolean, XXRequiresCostCenters boolean, XXClientComplianceCostCenterID integer,
+  XXClientCompliancePostingCodeID integer, XXClientTransactionAccountID integer, XXGroupComplianceCostCenterID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientName::varchar, (SELECT g.GroupName::varchar FROM Groups g WHERE g.GroupID = $2),
+    EXISTS (SELECT 1 FROM LoadStagesForViolationItem($1, $3) s WHERE s.AssessFine),
+    coalesce(c.CostCenters, false), c.ComplianceCostCenterID, c.CompliancePostingCodeID, c.ComplianceTransactionAccountID,
+    (SELECT g.CostCenterID FROM Groups g WHERE g.GroupID = $2)
+  FROM Clients c WHERE c.ClientID = $1
+$$;
+
+-- ===== Overrides ArchitecturalProcess.LoadOverrides reads =====
+
+-- ArchitecturalFeeOverride.Save: "[SaveArchitecturalStageFeeOverride]" (@NewID out) adds (OverrideID 0) or changes an association's
+-- amount for a stage fee, or leaves it out (Include false).
+CREATE OR REPLACE FUNCTION SaveArchitecturalStageFeeOverride(p_OverrideID integer, p_ClientID integer, p_FeeID integer, p_Amount numeric,
+  p_Include boolean, p_IsDeleted boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_OverrideID, 0) > 0 THEN
+    UPDATE ArchitecturalStageFeeOverrides SET ClientID = p_ClientID, FeeID = p_FeeID, Amount = p_Amount, Included = coalesce(p_Include, true),
+      IsDeleted = coalesce(p_IsDeleted, false), ModifiedBy = p_UserID WHERE OverrideID = p_OverrideID;
+    NewID := p_OverrideID;
+  ELSE
+    INSERT INTO ArchitecturalStageFeeOverrides (ClientID, FeeID, Amount, Included, IsDeleted, ModifiedBy)
+    VALUES (p_ClientID, p_FeeID, p_Amount, coalesce(p_Include, true), coalesce(p_IsDeleted, false), p_UserID) RETURNING OverrideID INTO NewID;
+  END IF;
+END $$;
+
+-- "EXEC [LoadAllClientDelinquencyStageFeeOverrides] <ClientID>" -> the association's stage fee overrides with their stage
+-- (StageID, FeeID, Included, Amount).
+CREATE OR REPLACE FUNCTION LoadAllClientDelinquencyStageFeeOverrides(p_ClientID integer)
+RETURNS TABLE (OverrideID integer, StageID integer, FeeID integer, Included boolean, Amount numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT o.OverrideID, f.StageID, o.FeeID, o.Included, o.Amount FROM ArchitecturalStageFeeOverrides o JOIN ArchitecturalStageFees f ON f.FeeID = o.FeeID
+  WHERE o.ClientID = $1 AND NOT o.IsDeleted ORDER BY f.StageID, o.FeeID
+$$;
+
+-- "EXEC LoadClientDelinquencyOverrides <ClientID>" -> the association's own stage settings, with the template's name.
+CREATE OR REPLACE FUNCTION LoadClientDelinquencyOverrides(p_ClientID integer)
+RETURNS TABLE (OverrideID integer, StageID integer, ClientID integer, ProcessID integer, Excluded boolean, AssessFine boolean, FollowUpDays integer,
+  IncludeCoupon boolean, SendLetter boolean, OverrideMailMatrix boolean, SendStatement boolean, StatementHold boolean, TemplateID integer, TemplateName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT o.OverrideID, o.StageID, o.ClientID, o.ProcessID, o.Excluded, o.AssessFine, o.FollowUpDays, o.IncludeCoupon, o.SendLetter, o.OverrideMailMatrix,
+    o.SendStatement, o.StatementHold, o.TemplateID, t.Name::varchar
+  FROM DelinquencyOverrides o LEFT JOIN Templates t ON t.TemplateID = o.TemplateID
+  WHERE o.ClientID = $1 AND NOT coalesce(o.IsDeleted, false) ORDER BY o.StageID
+$$;

@@ -173,3 +173,7 @@ ALTER TABLE EmailReports ADD COLUMN IF NOT EXISTS DateCreated timestamp DEFAULT 
 -- The expense account (and cost center) an association books a maintenance company's line item code to (frmProblem's invoice).
 CREATE TABLE IF NOT EXISTS VendorCodeDetails (VendorCodeID serial PRIMARY KEY, VendorID integer, ClientID integer, Code varchar(50),
   Description varchar(200), ExpenseGLAccountID integer, CostCenterID integer, ModifiedBy integer);
+
+-- An association's amount for, or leaving out of, a stage fee (ArchitecturalFeeOverride).
+CREATE TABLE IF NOT EXISTS ArchitecturalStageFeeOverrides (OverrideID serial PRIMARY KEY, ClientID integer, FeeID integer, Amount numeric(19,4),
+  Included boolean NOT NULL DEFAULT true, ModifiedBy integer, IsDeleted boolean NOT NULL DEFAULT false);
