@@ -1966,3 +1966,573 @@ CREATE VIEW TemplateRow AS
 -- frmTemplatesCE, 062 frmStage: "EXEC LoadTemplate <TemplateID>" -> the template.
 CREATE OR REPLACE FUNCTION LoadTemplate(p_TemplateID integer) RETURNS SETOF TemplateRow
 LANGUAGE sql STABLE AS $$ SELECT * FROM TemplateRow t WHERE t.TemplateID = $1 $$;
+
+-- ===== Violations (frmDXViolationViewer) =====
+
+-- The violations as the viewer lists them: the home and its current owner, the knowledge-base category and item, the
+-- inspector, the latest action (its date, author and the letter template waiting to print when not printed), the next
+-- action date (the latest action's manual date unless empty, else its date plus its stage's follow-up days), the next hearing, the
+-- item's fine, the notes, and the status text (Past Due: open and the next action date gone by).
+DROP VIEW IF EXISTS ViolationViewerRow CASCADE;
+CREATE VIEW ViolationViewerRow AS
+  SELECT y.*, CASE WHEN y.Status = 0 AND y.NextActionDate < now()::date THEN 'Past Due'
+                   WHEN y.Status = 0 THEN 'Open' WHEN y.Status = 1 THEN 'Closed' WHEN y.Status = 2 THEN 'Monitored'
+                   WHEN y.Status = 3 THEN 'Bypassed' ELSE 'Past Due' END::varchar AS StatusText,
+    to_char(y.NextActionDate, 'MM/DD/YYYY') AS NextActionDateString
+  FROM (
+    SELECT false AS colPrint, v.ViolationID, v.ViolationNumber::varchar AS ViolationNumber, v.ClientID, c.ClientName::varchar AS ClientName,
+      v.GroupID, g.GroupName::varchar AS GroupName, v.UnitID, v.UnitAccountID, ua.AccountNumber::varchar AS UnitAccountNumber,
+      (SELECT ct.DisplayName::varchar FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID
+       WHERE l.UnitAccountID = v.UnitAccountID ORDER BY l.IsPrimary DESC LIMIT 1) AS DisplayName,
+      (SELECT lg.Name::varchar FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID
+         JOIN Languages lg ON lg.LanguageId = ct.PreferredLanguageID
+       WHERE l.UnitAccountID = v.UnitAccountID ORDER BY l.IsPrimary DESC LIMIT 1) AS PreferredLanguage,
+      u.Address1::varchar AS Address, u.LotNumber, u.UnitNumber::varchar AS UnitNumber, u.DriveOrder, v.KBCatID, k.CategoryName::varchar AS CategoryName,
+      v.KBItemID, i.ItemName::varchar AS ItemName, v.InspectorID, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, ''))::varchar AS Inspector,
+      v.RequiredAction, v.Description, v.ViolationDate, v.ClosedDate, v.Status, v.Print, v.MonitoredReasonID, mr.Reason::varchar AS MonitoredReason,
+      la.ActionDate AS LastVActionDate, la.Author::varchar AS LastVActionPerson, la.StageID,
+      CASE WHEN la.Printed THEN NULL ELSE la.TemplateName END::varchar AS TemplateName,
+      coalesce(CASE WHEN la.ManualNextActionDate > '1901-01-01' THEN la.ManualNextActionDate END,
+               la.ActionDate + make_interval(days => coalesce(st.FollowUpDays, 0)), v.ViolationDate) AS NextActionDate,
+      (SELECT min(h.HearingDate) FROM Hearings h WHERE h.ViolationID = v.ViolationID AND NOT h.IsDeleted AND h.HearingDate >= now()::date) AS HearingDate,
+      i.FineAmount AS NextFineAmount,
+      (SELECT n.Note::text FROM Notes n WHERE n.RefType = 5 AND n.RefID = v.ViolationID AND NOT n.IsDeleted ORDER BY n.NoteDate DESC, n.NoteID DESC LIMIT 1) AS MostRecentNote,
+      (SELECT string_agg(n.Note::text, E'\n' ORDER BY n.NoteDate, n.NoteID) FROM Notes n WHERE n.RefType = 5 AND n.RefID = v.ViolationID AND NOT n.IsDeleted) AS AllNotes,
+      c.InActive AS ClientInactive, c.DivisionID, v.IsDeleted
+    FROM Violations v
+      LEFT JOIN Clients c ON c.ClientID = v.ClientID LEFT JOIN Groups g ON g.GroupID = v.GroupID LEFT JOIN Units u ON u.UnitID = v.UnitID
+      LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = v.UnitAccountID LEFT JOIN KBCategories k ON k.KBCatID = v.KBCatID
+      LEFT JOIN KBItems i ON i.KBItemID = v.KBItemID LEFT JOIN Employees e ON e.EmployeeID = v.InspectorID
+      LEFT JOIN ViolationMonitoredReasons mr ON mr.ReasonID = v.MonitoredReasonID
+      LEFT JOIN LATERAL (SELECT a.* FROM ViolationActions a WHERE a.ViolationID = v.ViolationID AND NOT a.IsDeleted
+                         ORDER BY a.ActionDate DESC, a.VActionID DESC LIMIT 1) la ON true
+      LEFT JOIN NotificationStages st ON st.StageID = la.StageID
+  ) y;
+
+-- frmDXViolationViewer: "EXEC LoadViolations <UnitID>, <GroupID>, <ClientID>, <DivisionID>, <all>, <awaiting printing>, <open>,
+-- <past due>, <monitored>, <closed>, <bypassed> (flags 1/0), <custom dates>, <from>, <to>, <InspectorID>, <KBCatID>, <KBItemID>,
+-- <date from: 0 created, 1 last status, 2 last action>, <UserID>, <show inactive associations>" -> the violations of the scope
+-- (0: any) in the chosen statuses (awaiting printing: a letter waits), dates, category and item; the inspector filters
+-- only when it is not the viewing user (the viewer sends the user for "any inspector").
+CREATE OR REPLACE FUNCTION LoadViolations(p_UnitID integer, p_GroupID integer, p_ClientID integer, p_DivisionID integer, p_All integer,
+  p_AwaitingPrinting integer, p_Open integer, p_PastDue integer, p_Monitored integer, p_Closed integer, p_Bypassed integer, p_CustomDates integer,
+  p_DateStart timestamp, p_DateEnd timestamp, p_InspectorID integer, p_KBCatID integer, p_KBItemID integer, p_DateFromOption integer, p_UserID integer,
+  p_ShowInactiveClients integer)
+RETURNS SETOF ViolationViewerRow
+LANGUAGE sql STABLE AS $$
+  SELECT r.* FROM ViolationViewerRow r
+  WHERE NOT r.IsDeleted
+    AND (coalesce($1, 0) = 0 OR r.UnitID = $1) AND (coalesce($2, 0) = 0 OR r.GroupID = $2) AND (coalesce($3, 0) = 0 OR r.ClientID = $3)
+    AND (coalesce($4, 0) = 0 OR r.DivisionID = $4) AND (coalesce($20, 0) <> 0 OR NOT coalesce(r.ClientInactive, false))
+    AND (coalesce($5, 0) <> 0
+         OR (coalesce($6, 0) <> 0 AND r.TemplateName IS NOT NULL AND r.Print)
+         OR (coalesce($7, 0) <> 0 AND r.StatusText = 'Open') OR (coalesce($8, 0) <> 0 AND r.StatusText = 'Past Due')
+         OR (coalesce($9, 0) <> 0 AND r.Status = 2) OR (coalesce($10, 0) <> 0 AND r.Status = 1) OR (coalesce($11, 0) <> 0 AND r.Status = 3))
+    AND (coalesce($12, 0) = 0 OR CASE coalesce($18, 0) WHEN 2 THEN coalesce(r.LastVActionDate, r.ViolationDate)
+                                                      WHEN 1 THEN coalesce(r.ClosedDate, r.LastVActionDate, r.ViolationDate)
+                                                      ELSE r.ViolationDate END BETWEEN coalesce($13, '-infinity') AND coalesce($14, 'infinity'))
+    AND (coalesce($15, 0) = 0 OR $15 = $19 OR r.InspectorID = $15)
+    AND (coalesce($16, 0) = 0 OR r.KBCatID = $16) AND (coalesce($17, 0) = 0 OR r.KBItemID = $17)
+  ORDER BY r.ViolationDate DESC
+$$;
+
+-- frmDXViolationViewer: "[ReloadViolation] @ViolationID" -> the violation's viewer row again.
+CREATE OR REPLACE FUNCTION ReloadViolation(p_ViolationID integer) RETURNS SETOF ViolationViewerRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM ViolationViewerRow r WHERE r.ViolationID = $1 $$;
+
+-- ===== The knowledge base an association uses, inspectors, letters (frmViolation, frmProblem, frmKBSettings) =====
+
+-- frmKBSettings: "EXEC KBClientAssignCategory <checked 1/0>, <KBCatID>, <ClientID>" / "EXEC KBClientAssignItem <checked>, <KBItemID>,
+-- <ClientID>" set whether the association uses the category or item.
+CREATE OR REPLACE FUNCTION KBClientAssignCategory(p_Assigned integer, p_KBCatID integer, p_ClientID integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM ClientKBAssignments WHERE ClientID = $3 AND AssignType = 0 AND AssignID = $2;
+  INSERT INTO ClientKBAssignments (ClientID, AssignType, AssignID, Assigned) VALUES ($3, 0, $2, coalesce($1, 0) <> 0);
+$$;
+CREATE OR REPLACE FUNCTION KBClientAssignItem(p_Assigned integer, p_KBItemID integer, p_ClientID integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM ClientKBAssignments WHERE ClientID = $3 AND AssignType = 1 AND AssignID = $2;
+  INSERT INTO ClientKBAssignments (ClientID, AssignType, AssignID, Assigned) VALUES ($3, 1, $2, coalesce($1, 0) <> 0);
+$$;
+
+-- frmViolation (0), frmProblem (1), frmKBSettings: "EXEC LoadClientKBCategories <KBCatType>, <ClientID>" -> the categories of the
+-- kind, with whether the association uses each (Assigned).
+CREATE OR REPLACE FUNCTION LoadClientKBCategories(p_KBCatType integer, p_ClientID integer)
+RETURNS TABLE (KBCatID integer, CategoryName varchar, KBCatType integer, Inactive boolean, Assigned boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT k.KBCatID, k.CategoryName::varchar, k.KBCatType, coalesce(k.Inactive, false),
+    coalesce((SELECT a.Assigned FROM ClientKBAssignments a WHERE a.ClientID = $2 AND a.AssignType = 0 AND a.AssignID = k.KBCatID), true)
+  FROM KBCategories k WHERE k.KBCatType = $1 AND NOT coalesce(k.IsDeleted, false) ORDER BY k.CategoryName
+$$;
+
+-- frmViolation, frmProblem, frmKBSettings: "EXEC LoadClientKBItems <KBCatID>, <ClientID>" -> the category's items, with whether the
+-- association uses each and its own required action (OVRRequiredAction).
+CREATE OR REPLACE FUNCTION LoadClientKBItems(p_KBCatID integer, p_ClientID integer)
+RETURNS TABLE (KBItemID integer, KBItemType integer, KBCatID integer, ItemName varchar, RequiredAction text, Score integer, QuickPicker boolean,
+  ViolationType integer, Inactive boolean, OVRRequiredAction text, Assigned boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT i.KBItemID, i.KBItemType, i.KBCatID, i.ItemName::varchar, i.RequiredAction::text, i.Score, coalesce(i.QuickPicker, false), i.ViolationType,
+    coalesce(i.Inactive, false),
+    (SELECT o.RequiredAction::text FROM KBItemOverrides o WHERE o.KBItemID = i.KBItemID AND o.ClientID = $2 ORDER BY o.ID DESC LIMIT 1),
+    coalesce((SELECT a.Assigned FROM ClientKBAssignments a WHERE a.ClientID = $2 AND a.AssignType = 1 AND a.AssignID = i.KBItemID), true)
+  FROM KBItems i WHERE i.KBCatID = $1 AND NOT coalesce(i.IsDeleted, false) ORDER BY i.ItemName
+$$;
+
+-- frmViolation, frmProblem: "EXEC LoadProblemInspectors" -> the employees who may inspect (InspectorID, Inspector, Active).
+CREATE OR REPLACE FUNCTION LoadProblemInspectors() RETURNS TABLE (InspectorID integer, Inspector text, Active boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT e.EmployeeID, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')), coalesce(e.Active, true)
+  FROM Employees e WHERE NOT coalesce(e.IsDeleted, false) ORDER BY 2
+$$;
+
+-- frmViolation, frmProblem: "[LoadLettersForViolationsAndWorkOrders] @RefType, @RefID" -> the letters printed for the violation or
+-- work order (the printed documents of the object, with their template).
+CREATE OR REPLACE FUNCTION LoadLettersForViolationsAndWorkOrders(p_RefType integer, p_RefID integer)
+RETURNS TABLE (RefType integer, RefID integer, PDocID integer, ActionDate timestamp, TemplateName varchar, Username text)
+LANGUAGE sql STABLE AS $$
+  SELECT p.RefType, p.RefID, p.PDocID, coalesce(p.DatePrinted, p.DateCreated)::timestamp, t.Name::varchar, ''::text
+  FROM PrintedDocuments p LEFT JOIN Templates t ON t.TemplateID = p.TemplateID
+  WHERE p.RefType = $1 AND p.RefID = $2 AND NOT coalesce(p.IsDeleted, false) ORDER BY 4, p.PDocID
+$$;
+
+-- ===== Maintenance (frmDXMaintenanceViewer, frmProblem, the maintenance company's lists) =====
+
+-- frmDXMaintenanceViewer: "... INNER JOIN udfGetMaintCompanyInvoicedValue() mdi ON p.ProblemID = mdi.ProblemID" -> for each work order,
+-- whether the maintenance company has invoiced it (an invoice, or a time/material entry marked invoiced).
+CREATE OR REPLACE FUNCTION udfGetMaintCompanyInvoicedValue() RETURNS TABLE (ProblemID integer, Invoiced boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT p.ProblemID, EXISTS (SELECT 1 FROM MaintenanceCompanyInvoices i WHERE i.ProblemID = p.ProblemID AND NOT coalesce(i.IsDeleted, false))
+    OR EXISTS (SELECT 1 FROM TimeMaterialEntries t WHERE t.ProblemID = p.ProblemID AND coalesce(t.Invoiced, false) AND NOT coalesce(t.IsDeleted, false))
+  FROM MaintenanceProblems p
+$$;
+
+-- The work orders as the maintenance viewer lists them (RefType 3: a home, 4: a common area): the place, the home's owner, the
+-- knowledge-base category and item, inspector, vendor and assignee, the latest action (its date and the letter template
+-- waiting to print when not printed), the next action date (the latest action's deadline, else the work order's; the
+-- program's empty date, before 1901, is none), notes,
+-- whether it is invoiced, and the status text (Past Due: open and the deadline gone by).
+DROP VIEW IF EXISTS ProblemViewerRow CASCADE;
+CREATE VIEW ProblemViewerRow AS
+  SELECT y.*, CASE WHEN y.Status = 0 AND y.NextActionDate < now()::date THEN 'Past Due' WHEN y.Status = 0 THEN 'Open' WHEN y.Status = 1 THEN 'Closed'
+                   WHEN y.Status = 2 THEN 'Monitored' WHEN y.Status = 3 THEN 'Service Request' ELSE 'Completed' END::varchar AS StatusText,
+    to_char(y.NextActionDate, 'MM/DD/YYYY') AS NextActionDateString, to_char(y.DeadlineDate, 'MM/DD/YYYY') AS DeadlineDateString
+  FROM (
+    SELECT false AS colPrint, p.ProblemID, p.WorkOrderNumber::varchar AS WorkOrderNumber, p.ClientID, c.ClientName::varchar AS ClientName, p.GroupID,
+      g.GroupName::varchar AS GroupName, p.RefType, p.RefID, CASE WHEN p.RefType = 3 THEN p.RefID END AS UnitID,
+      CASE WHEN p.RefType = 4 THEN ca.Name END::varchar AS CommonArea, u.Address1::varchar AS Address, u.Address1::varchar AS UnitAddress, u.LotNumber,
+      u.UnitNumber::varchar AS UnitNumber, u.DriveOrder,
+      (SELECT ct.DisplayName::varchar FROM UnitAccounts ua JOIN LinkContactToUnitAccount l ON l.UnitAccountID = ua.UnitAccountID JOIN Contacts ct ON ct.ContactID = l.ContactID
+       WHERE p.RefType = 3 AND ua.UnitID = p.RefID AND NOT ua.IsDeleted ORDER BY ua.IsCurrent DESC, l.IsPrimary DESC LIMIT 1) AS DisplayName,
+      p.KBCatID, k.CategoryName::varchar AS CategoryName, p.KBItemID, i.ItemName::varchar AS ItemName, k.CategoryName::varchar AS MaintenanceType,
+      p.InspectorID, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, ''))::varchar AS Inspector, p.VendorID,
+      coalesce(v.CompanyName, v.VendorName)::varchar AS Vendor, p.AssignedTo, trim(coalesce(a.FirstName, '') || ' ' || coalesce(a.LastName, ''))::varchar AS AssignedToName,
+      p.RequestedBy, p.RequestedBy::varchar AS colRequestedByString, p.Description, p.ProblemDate, p.ProblemDate AS ViolationDate,
+      CASE WHEN p.DeadlineDate > '1901-01-01' THEN p.DeadlineDate END AS DeadlineDate,
+      p.Status, p.Print, la.ActionDate AS LastVActionDate, CASE WHEN la.Printed THEN NULL ELSE coalesce(la.TemplateName, p.PrintTemplateName) END::varchar AS TemplateName,
+      coalesce(CASE WHEN la.DeadlineDate > '1901-01-01' THEN la.DeadlineDate END, CASE WHEN p.DeadlineDate > '1901-01-01' THEN p.DeadlineDate END,
+               p.ProblemDate) AS NextActionDate,
+      (SELECT n.Note::text FROM Notes n WHERE n.RefType = 6 AND n.RefID = p.ProblemID AND NOT n.IsDeleted ORDER BY n.NoteDate DESC, n.NoteID DESC LIMIT 1) AS MostRecentNote,
+      (SELECT string_agg(n.Note::text, E'\n' ORDER BY n.NoteDate, n.NoteID) FROM Notes n WHERE n.RefType = 6 AND n.RefID = p.ProblemID AND NOT n.IsDeleted) AS AllNotes,
+      iv.Invoiced, c.InActive AS ClientInactive, c.DivisionID, p.IsDeleted,
+      (SELECT max(x.ActionDate) FROM ProblemActions x WHERE x.ProblemID = p.ProblemID AND NOT x.IsDeleted AND x.ActionType = 1) AS ClosedDate
+    FROM MaintenanceProblems p
+      LEFT JOIN Clients c ON c.ClientID = p.ClientID LEFT JOIN Groups g ON g.GroupID = p.GroupID
+      LEFT JOIN Units u ON p.RefType = 3 AND u.UnitID = p.RefID LEFT JOIN CommonAreas ca ON p.RefType = 4 AND ca.CommonAreaID = p.RefID
+      LEFT JOIN KBCategories k ON k.KBCatID = p.KBCatID LEFT JOIN KBItems i ON i.KBItemID = p.KBItemID
+      LEFT JOIN Employees e ON e.EmployeeID = p.InspectorID LEFT JOIN Employees a ON a.EmployeeID = p.AssignedTo LEFT JOIN Vendors v ON v.VendorID = p.VendorID
+      LEFT JOIN udfGetMaintCompanyInvoicedValue() iv ON iv.ProblemID = p.ProblemID
+      LEFT JOIN LATERAL (SELECT x.* FROM ProblemActions x WHERE x.ProblemID = p.ProblemID AND NOT x.IsDeleted ORDER BY x.ActionDate DESC, x.PActionID DESC LIMIT 1) la ON true
+  ) y;
+
+-- frmDXMaintenanceViewer: "EXEC LoadProblems <level: 3 home, 4 common area, 0 any>, <its ID>, <GroupID>, <ClientID>, <DivisionID>, <all>,
+-- <awaiting printing>, <open>, <past due>, <monitored>, <service requests>, <closed> (1/0), <all dates>, <from>, <to>, <InspectorID>,
+-- <KBCatID>, <KBItemID>, <VendorID>, <invoiced: 0 any, 1 yes, 2 no>, <AssignedTo>, <dates are the closing date>, <UserID>,
+-- <show inactive associations>" -> the work orders of the scope (0: any) in the chosen statuses and dates; the inspector
+-- filters only when it is not the viewing user (the viewer sends the user for "any inspector").
+CREATE OR REPLACE FUNCTION LoadProblems(p_Level integer, p_RefID integer, p_GroupID integer, p_ClientID integer, p_DivisionID integer, p_All integer,
+  p_AwaitingPrinting integer, p_Open integer, p_PastDue integer, p_Monitored integer, p_ServiceRequests integer, p_Closed integer, p_AllDates integer,
+  p_DateStart timestamp, p_DateEnd timestamp, p_InspectorID integer, p_KBCatID integer, p_KBItemID integer, p_VendorID integer, p_Invoiced integer,
+  p_AssignedTo integer, p_ByClosedDate integer, p_UserID integer, p_ShowInactiveClients integer)
+RETURNS SETOF ProblemViewerRow
+LANGUAGE sql STABLE AS $$
+  SELECT r.* FROM ProblemViewerRow r
+  WHERE NOT r.IsDeleted
+    AND (coalesce($1, 0) = 0 OR (r.RefType = $1 AND (coalesce($2, 0) = 0 OR r.RefID = $2)))
+    AND (coalesce($3, 0) = 0 OR r.GroupID = $3) AND (coalesce($4, 0) = 0 OR r.ClientID = $4) AND (coalesce($5, 0) = 0 OR r.DivisionID = $5)
+    AND (coalesce($24, 0) <> 0 OR NOT coalesce(r.ClientInactive, false))
+    AND (coalesce($6, 0) <> 0
+         OR (coalesce($7, 0) <> 0 AND r.TemplateName IS NOT NULL AND r.Print)
+         OR (coalesce($8, 0) <> 0 AND r.StatusText = 'Open') OR (coalesce($9, 0) <> 0 AND r.StatusText = 'Past Due')
+         OR (coalesce($10, 0) <> 0 AND r.Status = 2) OR (coalesce($11, 0) <> 0 AND r.Status = 3) OR (coalesce($12, 0) <> 0 AND r.Status = 1))
+    AND (coalesce($13, 1) <> 0 OR CASE WHEN coalesce($22, 0) <> 0 THEN r.ClosedDate ELSE r.ProblemDate END
+                                  BETWEEN coalesce($14, '-infinity') AND coalesce($15, 'infinity'))
+    AND (coalesce($16, 0) = 0 OR $16 = $23 OR r.InspectorID = $16)
+    AND (coalesce($17, 0) = 0 OR r.KBCatID = $17) AND (coalesce($18, 0) = 0 OR r.KBItemID = $18) AND (coalesce($19, 0) = 0 OR r.VendorID = $19)
+    AND (coalesce($20, 0) = 0 OR ($20 = 1 AND coalesce(r.Invoiced, false)) OR ($20 = 2 AND NOT coalesce(r.Invoiced, false)))
+    AND (coalesce($21, 0) = 0 OR r.AssignedTo = $21)
+  ORDER BY r.ProblemDate DESC
+$$;
+
+-- frmProblem: "EXEC [LoadCommonArea] <CommonAreaID>" -> the common area.
+CREATE OR REPLACE FUNCTION LoadCommonArea(p_CommonAreaID integer) RETURNS SETOF CommonAreas
+LANGUAGE sql STABLE AS $$ SELECT * FROM CommonAreas c WHERE c.CommonAreaID = $1 $$;
+
+-- frmProblem (a rental group's home): "EXEC [GetUnitAccountForRentalGroup] <GroupID>" -> the group's account (the current one first).
+CREATE OR REPLACE FUNCTION GetUnitAccountForRentalGroup(p_GroupID integer) RETURNS SETOF UnitAccountDetail
+LANGUAGE sql STABLE AS $$
+  SELECT d.* FROM UnitAccountDetail d JOIN Units u ON u.UnitID = d.UnitID
+  WHERE u.GroupID = $1 AND NOT d.IsDeleted ORDER BY d.IsCurrent DESC, d.UnitAccountID
+$$;
+
+-- frmProblem: "EXEC LoadTimeMaterialsEntries <ProblemID>" -> the work order's time and material entries with their category.
+CREATE OR REPLACE FUNCTION LoadTimeMaterialsEntries(p_ProblemID integer)
+RETURNS TABLE (TMID integer, ProblemID integer, Type integer, RefID integer, PartNumber varchar, Name varchar, Description text, Quantity numeric,
+  UnitCost numeric, SalesTax numeric, TotalCost numeric, Date timestamp, Location varchar, CategoryID integer, Category varchar, Invoiced boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT t.TMID, t.ProblemID, t.Type, t.RefID, t.PartNumber::varchar, t.Name::varchar, t.Description::text, t.Quantity::numeric, t.UnitCost::numeric,
+    t.SalesTax::numeric, t.TotalCost::numeric, t.Date::timestamp, t.Location::varchar, t.CategoryID, c.Category::varchar, coalesce(t.Invoiced, false)
+  FROM TimeMaterialEntries t LEFT JOIN MaintenanceCategories c ON c.CategoryID = t.CategoryID
+  WHERE t.ProblemID = $1 AND NOT coalesce(t.IsDeleted, false) ORDER BY t.Date, t.TMID
+$$;
+
+-- The maintenance company's lists: "EXEC LoadMaintenanceCompanyCategories" (CategoryID, Category, LineItemCode), "EXEC
+-- LoadMaintenanceCompanyLocations" (the tax locations: MLocID, Location, SalesTax), "EXEC LoadMaterials", "EXEC LoadTimeTypes".
+CREATE OR REPLACE FUNCTION LoadMaintenanceCompanyCategories() RETURNS SETOF MaintenanceCategories
+LANGUAGE sql STABLE AS $$ SELECT * FROM MaintenanceCategories c WHERE NOT c.IsDeleted ORDER BY c.Category $$;
+CREATE OR REPLACE FUNCTION LoadMaintenanceCompanyLocations() RETURNS SETOF MaintenanceLocations
+LANGUAGE sql STABLE AS $$ SELECT * FROM MaintenanceLocations l WHERE NOT l.IsDeleted ORDER BY l.Location $$;
+CREATE OR REPLACE FUNCTION LoadMaterials() RETURNS SETOF Materials
+LANGUAGE sql STABLE AS $$ SELECT * FROM Materials m WHERE NOT m.IsDeleted ORDER BY m.PartNumber, m.MaterialID $$;
+CREATE OR REPLACE FUNCTION LoadTimeTypes() RETURNS SETOF TimeTypes
+LANGUAGE sql STABLE AS $$ SELECT * FROM TimeTypes t WHERE NOT t.IsDeleted ORDER BY t.Name $$;
+
+-- frmVendors, frmMaintenanceCompany: "EXEC LoadVendorsShort <level: -1 all, 0 division, 1 association>, <its ID>" -> the vendors
+-- (assigned to the division or association).
+CREATE OR REPLACE FUNCTION LoadVendorsShort(p_Level integer, p_RefID integer)
+RETURNS TABLE (VendorID integer, CompanyName varchar, DBA varchar, Location varchar, PrimaryContactName varchar, Phone varchar, MaintenanceCompany boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT v.VendorID, v.CompanyName::varchar, v.DBA::varchar, v.Location::varchar, v.PrimaryContactName::varchar, v.Phone::varchar,
+    coalesce(v.MaintenanceCompany, false)
+  FROM Vendors v
+  WHERE NOT v.IsDeleted AND (coalesce($1, -1) = -1 OR EXISTS (SELECT 1 FROM VendorAssignments a WHERE a.VendorID = v.VendorID AND a.RefType = $1
+                                                               AND a.RefID = $2 AND NOT coalesce(a.DoNotAllow, false)))
+  ORDER BY v.CompanyName, v.Location
+$$;
+
+-- frmMaintenanceCompany: "EXEC LoadVendorsForMaintenanceCompany" -> the vendors marked as the maintenance company's.
+CREATE OR REPLACE FUNCTION LoadVendorsForMaintenanceCompany()
+RETURNS TABLE (VendorID integer, CompanyName varchar, DBA varchar, Location varchar, PrimaryContactName varchar, Phone varchar, MaintenanceCompany boolean)
+LANGUAGE sql STABLE AS $$ SELECT * FROM LoadVendorsShort(-1, 0) v WHERE v.MaintenanceCompany $$;
+
+-- frmMaintenanceCompany: "EXEC LoadVendorContacts <VendorID>" -> the vendor's contacts; "EXEC LoadVendorContactsForMaintenanceCompany
+-- <VendorID>" -> those marked as the maintenance company's staff; frmMCTime: "EXEC LoadVendorContactsForAllMaintenanceCompanies" ->
+-- the staff of every maintenance company vendor (with their hourly rate).
+CREATE OR REPLACE FUNCTION LoadVendorContacts(p_VendorID integer) RETURNS SETOF VendorContacts
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM VendorContacts c WHERE c.VendorID = $1 AND NOT coalesce(c.IsDeleted, false) ORDER BY c.IsPrimary DESC, c.Name
+$$;
+CREATE OR REPLACE FUNCTION LoadVendorContactsForMaintenanceCompany(p_VendorID integer) RETURNS SETOF VendorContacts
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM VendorContacts c WHERE c.VendorID = $1 AND coalesce(c.MaintenanceCompany, false) AND NOT coalesce(c.IsDeleted, false) ORDER BY c.Name
+$$;
+CREATE OR REPLACE FUNCTION LoadVendorContactsForAllMaintenanceCompanies() RETURNS SETOF VendorContacts
+LANGUAGE sql STABLE AS $$
+  SELECT c.* FROM VendorContacts c JOIN Vendors v ON v.VendorID = c.VendorID AND coalesce(v.MaintenanceCompany, false) AND NOT v.IsDeleted
+  WHERE coalesce(c.MaintenanceCompany, false) AND NOT coalesce(c.IsDeleted, false) ORDER BY c.Name
+$$;
+
+-- ===== Templates (frmTemplatesCE, frmSelectTemplate, frmSendLetter2, frmProblem) =====
+
+-- "EXEC LoadTemplatesForClient <usage (TemplateTypes; -1 all)>, <ClientID>" -> the templates of the usage the association may use (its
+-- own and those for all), each with the association's default template of the usage (DefaultTemplate: its own before the one for all).
+CREATE OR REPLACE FUNCTION LoadTemplatesForClient(p_Usage integer, p_ClientID integer)
+RETURNS TABLE (TemplateID integer, Name varchar, Type integer, Filename varchar, Version timestamp, UseAsStage boolean, DefaultFollowUpDays integer,
+  DefaultAssessFine boolean, DefaultFineAmount numeric, AssignType integer, DateCreated timestamp, CreatedBy integer, LastModified timestamp,
+  ModifiedBy integer, FileExists boolean, InMailMatrix boolean, Usage integer, IsRTF boolean, ClientID integer, DefaultTemplate integer)
+LANGUAGE sql STABLE AS $$
+  SELECT t.TemplateID, t.Name::varchar, t.Type, t.FileName::varchar, t.Version::timestamp, t.UseAsStage, t.DefaultFollowUpDays, t.DefaultAssessFine,
+    t.DefaultFineAmount::numeric, t.AssignType, t.DateCreated, t.CreatedBy, t.LastModified, t.ModifiedBy, t.FileExists, t.InMailMatrix,
+    coalesce(t.Usage, t.UsageType), t.IsRTF, t.ClientID,
+    (SELECT d.TemplateID FROM DefaultTemplates d JOIN Templates x ON x.TemplateID = d.TemplateID AND NOT x.IsDeleted
+     WHERE d.ClientID IN (0, coalesce($2, 0)) AND NOT d.IsDeleted AND coalesce(x.Usage, x.UsageType) = coalesce(t.Usage, t.UsageType)
+     ORDER BY (d.ClientID = coalesce($2, 0)) DESC, d.DefaultTemplateID DESC LIMIT 1)
+  FROM TemplateRow t
+  WHERE NOT t.IsDeleted AND (coalesce($1, -1) = -1 OR coalesce(t.Usage, t.UsageType) = $1) AND coalesce(t.ClientID, 0) IN (0, coalesce($2, 0))
+  ORDER BY t.Name
+$$;
+
+-- frmTemplatesCE (the assignment tree): "EXEC LoadChildClients <ObjectType: 0 division, else all>, <its ID>" -> the associations under
+-- it (Children: its groups and homes, GroupChildren: its groups); "EXEC LoadGroups <ObjectType: 1 association, 2 group>, <its ID>" ->
+-- the association's top groups or the group's sub-groups (Children: their sub-groups).
+CREATE OR REPLACE FUNCTION LoadChildClients(p_ObjectType integer, p_ID integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, DivisionID integer, Inactive boolean, Children integer, GroupChildren integer)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName::varchar, c.DivisionID, c.InActive,
+    ((SELECT count(*) FROM Groups g WHERE g.ClientID = c.ClientID AND NOT coalesce(g.IsDeleted, false))
+     + (SELECT count(*) FROM Units u WHERE u.ClientID = c.ClientID AND NOT u.IsDeleted))::integer,
+    (SELECT count(*) FROM Groups g WHERE g.ClientID = c.ClientID AND NOT coalesce(g.IsDeleted, false))::integer
+  FROM Clients c WHERE NOT c.IsDeleted AND (coalesce($1, -1) <> 0 OR c.DivisionID = $2) ORDER BY c.ClientName
+$$;
+CREATE OR REPLACE FUNCTION LoadGroups(p_ObjectType integer, p_ID integer)
+RETURNS TABLE (GroupID integer, ID integer, ClientID integer, GroupName varchar, ParentID integer, Children integer)
+LANGUAGE sql STABLE AS $$
+  SELECT g.GroupID, g.GroupID, g.ClientID, g.GroupName::varchar, g.ParentID,
+    (SELECT count(*) FROM Groups s WHERE s.ParentID = g.GroupID AND s.ParentType = 2 AND NOT coalesce(s.IsDeleted, false))::integer
+  FROM Groups g
+  WHERE NOT coalesce(g.IsDeleted, false)
+    AND CASE WHEN $1 = 2 THEN g.ParentID = $2 AND g.ParentType = 2
+             ELSE g.ClientID = $2 AND NOT (coalesce(g.ParentType, 0) = 2 AND coalesce(g.ParentID, 0) > 0) END
+  ORDER BY g.GroupName
+$$;
+
+-- ===== E-mail recipients (frmSelectEmailRecipientType, the report viewer's e-mail) =====
+
+-- "EXEC LoadClientContactGroups <ClientID>, <DivisionID>" -> the association's contact groups (ClientID 0: those of the division's
+-- associations; 0 for both: all).
+CREATE OR REPLACE FUNCTION LoadClientContactGroups(p_ClientID integer, p_DivisionID integer) RETURNS TABLE (GroupID integer, ClientID integer, GroupName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT g.GroupID, g.ClientID, g.GroupName::varchar FROM ContactGroups g
+  WHERE NOT g.IsDeleted AND (CASE WHEN coalesce($1, 0) > 0 THEN g.ClientID = $1
+                                  WHEN coalesce($2, 0) > 0 THEN g.ClientID IN (SELECT c.ClientID FROM Clients c WHERE c.DivisionID = $2) ELSE true END)
+  ORDER BY g.GroupName, g.GroupID
+$$;
+
+-- frmSelectEmailRecipientType: "[LoadClientContactGroupIDs] @DivisionID, @ClientID, @GroupName" -> the contact groups of that name
+-- (of the association, or of the division's associations when ClientID is 0).
+CREATE OR REPLACE FUNCTION LoadClientContactGroupIDs(p_DivisionID integer, p_ClientID integer, p_GroupName varchar) RETURNS TABLE (GroupID integer)
+LANGUAGE sql STABLE AS $$ SELECT g.GroupID FROM LoadClientContactGroups($2, $1) g WHERE g.GroupName = $3 $$;
+
+-- The report viewer: "EXEC LoadEmailContacts <GroupID>, <owners>, <all owners>, <occupants>" -> the contacts of the group's homes'
+-- current accounts: the primary owner (all owners) and the occupants.
+CREATE OR REPLACE FUNCTION LoadEmailContacts(p_GroupID integer, p_Owners boolean, p_AllOwners boolean, p_Occupants boolean)
+RETURNS SETOF UnitAccountContactDetail
+LANGUAGE sql STABLE AS $$
+  SELECT c.* FROM UnitAccountContactDetail c JOIN UnitAccounts ua ON ua.UnitAccountID = c.LinkUnitAccountID AND ua.IsCurrent AND NOT ua.IsDeleted
+    JOIN Units u ON u.UnitID = ua.UnitID
+  WHERE u.GroupID = $1 AND NOT c.IsDeleted
+    AND ((coalesce($2, false) AND (c.IsPrimary OR (coalesce($3, false) AND c.IsOwner))) OR (coalesce($4, false) AND c.IsOccupant))
+  ORDER BY u.UnitID, c.ContactID
+$$;
+
+-- The report viewer: "EXEC LoadEmailClientContacts <GroupID>, <all>, <contact type (RefType)>, <contact group name or NULL>" -> the
+-- contacts of the group's association: all, or those of the type, or those in the named contact group.
+CREATE OR REPLACE FUNCTION LoadEmailClientContacts(p_GroupID integer, p_All boolean, p_RefType integer, p_GroupName varchar)
+RETURNS SETOF ClientContacts
+LANGUAGE sql STABLE AS $$
+  SELECT cc.* FROM ClientContacts cc
+  WHERE cc.ClientID = (SELECT g.ClientID FROM Groups g WHERE g.GroupID = $1) AND NOT coalesce(cc.IsDeleted, false)
+    AND (coalesce($2, false)
+         OR (coalesce($4, '') <> '' AND cc.ClientContactID IN (SELECT l.ContactID FROM LinkContactToContactGroup l JOIN ContactGroups cg ON cg.GroupID = l.ContactGroupID
+                                                             WHERE cg.GroupName = $4 AND cg.ClientID = cc.ClientID AND NOT cg.IsDeleted AND NOT l.IsDeleted))
+         OR (coalesce($4, '') = '' AND cc.RefType = $3))
+  ORDER BY cc.Name
+$$;
+
+-- ucDXEmail: "[GetContactFieldCodeHelperInfoByContactID] @ContactID" -> the merge fields of an e-mail to the homeowner: the
+-- association's name, its manager and the contact's name.
+CREATE OR REPLACE FUNCTION GetContactFieldCodeHelperInfoByContactID(p_ContactID integer) RETURNS TABLE (ClientName text, Manager text, Name text)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(c.ClientName, '')::text, coalesce(trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')), '')::text,
+    coalesce(ct.DisplayName, trim(coalesce(ct.FirstName, '') || ' ' || coalesce(ct.LastName, '')))::text
+  FROM Contacts ct
+    LEFT JOIN Clients c ON c.ClientID = coalesce(nullif(ct.ClientID, 0), (SELECT ua.ClientID FROM LinkContactToUnitAccount l JOIN UnitAccounts ua ON ua.UnitAccountID = l.UnitAccountID
+                                                                      WHERE l.ContactID = ct.ContactID ORDER BY ua.IsCurrent DESC LIMIT 1))
+    LEFT JOIN Employees e ON e.EmployeeID = c.ManagerID
+  WHERE ct.ContactID = $1
+$$;
+
+-- frmEmailReports: "[LoadEmailReports] @ReportType" -> the reports of sent e-mail of the kind (newest first); EmailAlertReportHelper:
+-- "[LoadEmailReportDataByID] @ReportID" -> one report's page and its lists of sent and failed addresses.
+CREATE OR REPLACE FUNCTION LoadEmailReports(p_ReportType integer)
+RETURNS TABLE (ReportID integer, ReportType integer, HasSuccessful boolean, HasFailures boolean, HTML text, JsonSuccessful text, JsonFailure text,
+  AlertID integer, Subject text, CampaignID text, CampaignIdInHeader boolean, DateCreated timestamp, "User" text)
+LANGUAGE sql STABLE AS $$
+  SELECT r.ReportID, r.ReportType, coalesce(r.HasSuccess, false), coalesce(r.HasFailure, false), r.HTML, r.JsonSuccessful, r.JsonFailure, r.AlertID,
+    r.Subject, r.CampaignID, coalesce(r.CampaignIdInHeader, false), r.DateCreated, ''::text
+  FROM EmailReports r WHERE r.ReportType = $1 AND NOT r.IsDeleted ORDER BY r.DateCreated DESC, r.ReportID DESC
+$$;
+CREATE OR REPLACE FUNCTION LoadEmailReportDataByID(p_ReportID integer) RETURNS TABLE (ReportID integer, HTML text, JsonSuccessful text, JsonFailure text)
+LANGUAGE sql STABLE AS $$ SELECT r.ReportID, r.HTML, r.JsonSuccessful, r.JsonFailure FROM EmailReports r WHERE r.ReportID = $1 $$;
+
+-- ===== A violation action's fine (frmViolation; the action's RefType 1 names the fine, RefID its FineID) =====
+
+-- "[CheckFineForViolationActionID] @ViolationActionID" -> how many fines the action assessed (scalar).
+CREATE OR REPLACE FUNCTION CheckFineForViolationActionID(p_ViolationActionID integer) RETURNS TABLE (FineCount integer)
+LANGUAGE sql STABLE AS $$
+  SELECT count(*)::integer FROM ViolationActions a JOIN Fines f ON f.FineID = a.RefID AND NOT f.IsDeleted
+  WHERE a.VActionID = $1 AND a.RefType = 1
+$$;
+
+-- "EXEC GetARTransactionFromViolationActionIDWithFine <VActionID>" -> the AR transaction that charged the action's fine.
+CREATE OR REPLACE FUNCTION GetARTransactionFromViolationActionIDWithFine(p_VActionID integer) RETURNS SETOF ARTransactionDetail
+LANGUAGE sql STABLE AS $$
+  SELECT t.* FROM ViolationActions a JOIN Fines f ON f.FineID = a.RefID AND NOT f.IsDeleted JOIN ARTransactionDetail t ON t.ARTransactionID = f.ARTransID
+  WHERE a.VActionID = $1 AND a.RefType = 1
+$$;
+
+-- "EXEC DeleteFineFromViolationActionID <VActionID>, <UserID>" drops the action's fine (its transaction has been reversed).
+CREATE OR REPLACE FUNCTION DeleteFineFromViolationActionID(p_VActionID integer, p_UserID integer) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Fines SET IsDeleted = true WHERE FineID IN (SELECT a.RefID FROM ViolationActions a WHERE a.VActionID = $1 AND a.RefType = 1)
+$$;
+
+-- frmInspections: "EXEC LoadInspections <GroupID>" -> the group's inspections with the inspector's name (a proxy is not kept).
+CREATE OR REPLACE FUNCTION LoadInspections(p_GroupID integer)
+RETURNS TABLE (InspectionID integer, InspectionDate timestamp, GroupID integer, InspectedBy integer, Inspector text, Notes text, Proxy varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT i.InspectionID, i.InspectionDate, i.GroupID, i.InspectedBy, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')), i.Notes, NULL::varchar
+  FROM Inspections i LEFT JOIN Employees e ON e.EmployeeID = i.InspectedBy
+  WHERE i.GroupID = $1 AND NOT i.IsDeleted ORDER BY i.InspectionDate DESC, i.InspectionID DESC
+$$;
+
+-- frmTimeEntries: "[TT_GetTimeEntries]" -> the time entries not deleted, newest first, under the grid's column names, kept in
+-- their case (the form matches them case-sensitively; the time as hh:mm:ss of its seconds).
+CREATE OR REPLACE FUNCTION TT_GetTimeEntries()
+RETURNS TABLE ("TimeID" integer, "ClientID" integer, "Client" varchar, "TimeSpan" integer, "Entry Date" timestamp, "Time (hh:mm:ss)" text,
+  "Description" text, "IsBillable" boolean, "Rate" integer, "Status" varchar, "TimeTypeID" integer, "Employee" text, "EmployeeID" integer)
+LANGUAGE sql STABLE AS $$
+  SELECT t.TimeID, t.ClientID, c.ClientName::varchar, t.TimeSpan, t.EntryDate,
+    to_char(make_interval(secs => coalesce(t.TimeSpan, 0)), 'HH24:MI:SS'), t.Description, coalesce(t.IsBillable, false), t.Rate, t.Status::varchar,
+    t.TimeTypeID, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')), t.WorkUserID
+  FROM TimeEntries t LEFT JOIN Clients c ON c.ClientID = t.ClientID LEFT JOIN Employees e ON e.EmployeeID = t.WorkUserID
+  WHERE NOT coalesce(t.IsDeleted, false) ORDER BY t.EntryDate DESC, t.TimeID DESC
+$$;
+
+-- ===== A work order's invoice lines (frmProblem) =====
+
+-- "EXEC GetVendorCodeDetails '<code>', <VendorID>, <ClientID>" -> the expense account and cost center the association books the
+-- vendor's line item code to; "[SaveVendorCodeDetails] @VendorID, @ClientID, @Code, @Description, @ExpenseGLAccountID, @CostCenterID,
+-- @UserID" keeps them.
+CREATE OR REPLACE FUNCTION GetVendorCodeDetails(p_Code varchar, p_VendorID integer, p_ClientID integer)
+RETURNS TABLE (VendorCodeID integer, Description varchar, CostCenterID integer, ExpenseGLAccountID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT d.VendorCodeID, d.Description, d.CostCenterID, d.ExpenseGLAccountID FROM VendorCodeDetails d
+  WHERE d.Code = $1 AND d.VendorID = $2 AND d.ClientID = $3 ORDER BY d.VendorCodeID DESC LIMIT 1
+$$;
+CREATE OR REPLACE FUNCTION SaveVendorCodeDetails(p_VendorID integer, p_ClientID integer, p_Code varchar, p_Description varchar,
+  p_ExpenseGLAccountID integer, p_CostCenterID integer, p_UserID integer) RETURNS void
+LANGUAGE plpgsql AS $$
+BEGIN
+  UPDATE VendorCodeDetails SET Description = p_Description, ExpenseGLAccountID = p_ExpenseGLAccountID, CostCenterID = p_CostCenterID,
+    ModifiedBy = p_UserID WHERE VendorID = p_VendorID AND ClientID = p_ClientID AND Code = p_Code;
+  IF NOT FOUND THEN
+    INSERT INTO VendorCodeDetails (VendorID, ClientID, Code, Description, ExpenseGLAccountID, CostCenterID, ModifiedBy)
+    VALUES (p_VendorID, p_ClientID, p_Code, p_Description, p_ExpenseGLAccountID, p_CostCenterID, p_UserID);
+  END IF;
+END $$;
+
+-- "LoadInvoiceExpenseGLAccounts" @ClientID -> the association's expense accounts to pick from (AccountID, AccountDisplayName).
+CREATE OR REPLACE FUNCTION LoadInvoiceExpenseGLAccounts(p_ClientID integer) RETURNS TABLE (AccountID integer, AccountDisplayName text, BankID integer)
+LANGUAGE sql STABLE AS $$ SELECT a.AccountID, a.DisplayName, a.BankID FROM ap_glaccounts($1, 1) a $$;
+
+-- ===== A knowledge-base item's and an association's own notification settings (frmKBOverride, frmViewNP) =====
+
+-- frmKBOverride: "EXEC LoadKBItemOverride <ClientID>, <KBItemID>" -> the association's own settings of the item.
+CREATE OR REPLACE FUNCTION LoadKBItemOverride(p_ClientID integer, p_KBItemID integer) RETURNS SETOF KBItemOverrides
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM KBItemOverrides o WHERE o.ClientID = $1 AND o.KBItemID = $2 AND NOT o.IsDeleted ORDER BY o.ID DESC
+$$;
+
+-- frmKBOverride: "EXEC LoadKBItemProcessOverrides <ClientID>, <KBItemID>" -> the item's own steps in the association's process, with
+-- the letter template's Name.
+CREATE OR REPLACE FUNCTION LoadKBItemProcessOverrides(p_ClientID integer, p_KBItemID integer)
+RETURNS TABLE (ID integer, ClientID integer, KBItemID integer, StageID integer, ActionType integer, Action varchar, InsertWhere integer, TemplateID integer,
+  FollowUpDays integer, FineAmount varchar, AssessFine boolean, Name varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT o.ID, o.ClientID, o.KBItemID, o.StageID, o.ActionType, o.Action::varchar, o.InsertWhere, o.TemplateID, o.FollowUpDays, o.FineAmount::varchar,
+    coalesce(o.AssessFine, false), t.Name::varchar
+  FROM KBItemProcessOverrides o LEFT JOIN Templates t ON t.TemplateID = o.TemplateID
+  WHERE o.ClientID = $1 AND o.KBItemID = $2 AND NOT o.IsDeleted ORDER BY o.ID
+$$;
+
+-- frmKBOverride: "EXEC LoadClientStagesWithOverrides <ClientID>, <ProcessID>" -> the process's stages with the association's own
+-- follow-up days, fine and assess-fine choice where it has them.
+CREATE OR REPLACE FUNCTION LoadClientStagesWithOverrides(p_ClientID integer, p_ProcessID integer)
+RETURNS TABLE (StageID integer, ProcessID integer, ProcessName varchar, ProcessType integer, IsDefaultProcess boolean, SendLetter boolean, TemplateID integer,
+  TemplateName varchar, AssessFine boolean, FineAmount varchar, FollowUpDays integer, SendOnClose boolean, DisplayOrder integer, AllowUserOverride boolean,
+  AutoAssessFine boolean, AutoAssessNum integer, AutoAssessFreq integer)
+LANGUAGE sql STABLE AS $$
+  SELECT s.StageID, s.ProcessID, p.ProcessName::varchar, p.ProcessType, coalesce(p.IsDefaultProcess, false), s.SendLetter, s.TemplateID, t.Name::varchar,
+    coalesce(o.AssessFine, s.AssessFine), coalesce(o.FineAmount, s.FineAmount)::varchar, coalesce(o.FollowUpDays, s.FollowUpDays), s.SendOnClose,
+    s.DisplayOrder, s.AllowUserOverride, s.AutoAssessFine, s.AutoAssessNum, s.AutoAssessFreq
+  FROM NotificationStages s JOIN NotificationProcesses p ON p.ProcessID = s.ProcessID LEFT JOIN Templates t ON t.TemplateID = s.TemplateID
+    LEFT JOIN ClientStageOverrides o ON o.StageID = s.StageID AND o.ClientID = $1
+  WHERE s.ProcessID = $2 AND NOT s.IsDeleted ORDER BY s.DisplayOrder, s.StageID
+$$;
+
+-- frmViewNP: "EXEC SaveClientStageOverrides <ClientID>, <StageID>, <follow-up days>, '<fine amount>', <assess fine 1/0>" keeps the
+-- association's own settings of the stage.
+CREATE OR REPLACE FUNCTION SaveClientStageOverrides(p_ClientID integer, p_StageID integer, p_FollowUpDays integer, p_FineAmount varchar,
+  p_AssessFine integer) RETURNS void
+LANGUAGE sql AS $$
+  DELETE FROM ClientStageOverrides WHERE ClientID = $1 AND StageID = $2;
+  INSERT INTO ClientStageOverrides (ClientID, StageID, FollowUpDays, FineAmount, AssessFine) VALUES ($1, $2, coalesce($3, 0), $4, coalesce($5, 0) <> 0);
+$$;
+
+-- NPSettings (mass advance of violations): "[GetNPSettingsForViolationMassAdvance] @ClientID, @GroupID, @KBItemID" -> the association's
+-- and group's names, whether the item's process (its override, else the association's compliance process) assesses fines, and
+-- the association's compliance cost center, posting code and transaction account with the group's cost center.
+CREATE OR REPLACE FUNCTION GetNPSettingsForViolationMassAdvance(p_ClientID integer, p_GroupID integer, p_KBItemID integer)
+RETURNS TABLE (XXClientName varchar, XXGroupName varchar, XXHasFines boolean, XXRequiresCostCenters boolean, XXClientComplianceCostCenterID integer,
+  XXClientCompliancePostingCodeID integer, XXClientTransactionAccountID integer, XXGroupComplianceCostCenterID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientName::varchar, (SELECT g.GroupName::varchar FROM Groups g WHERE g.GroupID = $2),
+    EXISTS (SELECT 1 FROM LoadStagesForViolationItem($1, $3) s WHERE s.AssessFine),
+    coalesce(c.CostCenters, false), c.ComplianceCostCenterID, c.CompliancePostingCodeID, c.ComplianceTransactionAccountID,
+    (SELECT g.CostCenterID FROM Groups g WHERE g.GroupID = $2)
+  FROM Clients c WHERE c.ClientID = $1
+$$;
+
+-- ===== Overrides ArchitecturalProcess.LoadOverrides reads =====
+
+-- ArchitecturalFeeOverride.Save: "[SaveArchitecturalStageFeeOverride]" (@NewID out) adds (OverrideID 0) or changes an association's
+-- amount for a stage fee, or leaves it out (Include false).
+CREATE OR REPLACE FUNCTION SaveArchitecturalStageFeeOverride(p_OverrideID integer, p_ClientID integer, p_FeeID integer, p_Amount numeric,
+  p_Include boolean, p_IsDeleted boolean, p_UserID integer, OUT NewID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF coalesce(p_OverrideID, 0) > 0 THEN
+    UPDATE ArchitecturalStageFeeOverrides SET ClientID = p_ClientID, FeeID = p_FeeID, Amount = p_Amount, Included = coalesce(p_Include, true),
+      IsDeleted = coalesce(p_IsDeleted, false), ModifiedBy = p_UserID WHERE OverrideID = p_OverrideID;
+    NewID := p_OverrideID;
+  ELSE
+    INSERT INTO ArchitecturalStageFeeOverrides (ClientID, FeeID, Amount, Included, IsDeleted, ModifiedBy)
+    VALUES (p_ClientID, p_FeeID, p_Amount, coalesce(p_Include, true), coalesce(p_IsDeleted, false), p_UserID) RETURNING OverrideID INTO NewID;
+  END IF;
+END $$;
+
+-- "EXEC [LoadAllClientDelinquencyStageFeeOverrides] <ClientID>" -> the association's stage fee overrides with their stage
+-- (StageID, FeeID, Included, Amount).
+CREATE OR REPLACE FUNCTION LoadAllClientDelinquencyStageFeeOverrides(p_ClientID integer)
+RETURNS TABLE (OverrideID integer, StageID integer, FeeID integer, Included boolean, Amount numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT o.OverrideID, f.StageID, o.FeeID, o.Included, o.Amount FROM ArchitecturalStageFeeOverrides o JOIN ArchitecturalStageFees f ON f.FeeID = o.FeeID
+  WHERE o.ClientID = $1 AND NOT o.IsDeleted ORDER BY f.StageID, o.FeeID
+$$;
+
+-- "EXEC LoadClientDelinquencyOverrides <ClientID>" -> the association's own stage settings, with the template's name.
+CREATE OR REPLACE FUNCTION LoadClientDelinquencyOverrides(p_ClientID integer)
+RETURNS TABLE (OverrideID integer, StageID integer, ClientID integer, ProcessID integer, Excluded boolean, AssessFine boolean, FollowUpDays integer,
+  IncludeCoupon boolean, SendLetter boolean, OverrideMailMatrix boolean, SendStatement boolean, StatementHold boolean, TemplateID integer, TemplateName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT o.OverrideID, o.StageID, o.ClientID, o.ProcessID, o.Excluded, o.AssessFine, o.FollowUpDays, o.IncludeCoupon, o.SendLetter, o.OverrideMailMatrix,
+    o.SendStatement, o.StatementHold, o.TemplateID, t.Name::varchar
+  FROM DelinquencyOverrides o LEFT JOIN Templates t ON t.TemplateID = o.TemplateID
+  WHERE o.ClientID = $1 AND NOT coalesce(o.IsDeleted, false) ORDER BY o.StageID
+$$;
+
+-- ArchitecturalProcessing: "EXEC GetArchitecturalLetterRecipients <UnitAccountID>" -> the account's owners who get its letters, each
+-- with how (DeliveryMethod 1 mail, 2 e-mail, 3 both: the contact's mailing matrix setting for the architectural correspondence, mail
+-- where none is set) and the address an e-mail goes to.
+CREATE OR REPLACE FUNCTION GetArchitecturalLetterRecipients(p_UnitAccountID integer)
+RETURNS TABLE (ContactID integer, DisplayName varchar, DeliveryMethod integer, RecipientEmail varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ContactID, c.DisplayName::varchar,
+    coalesce((SELECT CASE WHEN s.Mail AND s.Email THEN 3 WHEN s.Email THEN 2 WHEN s.Mail THEN 1 ELSE 0 END
+              FROM MailingMatrixItems i JOIN MailingMatrixSettings s ON s.MailingMatrixID = i.MailingMatrixID AND s.UserType = 0 AND s.RefID = c.ContactID
+              WHERE NOT i.IsDeleted AND i.UserType = 0 AND i.Correspondence ILIKE 'architectural%' ORDER BY i.MailingMatrixID LIMIT 1), 1),
+    coalesce(nullif(trim(c.Email1), ''), nullif(trim(c.Email), ''))::varchar
+  FROM UnitAccountContactDetail c
+  WHERE c.LinkUnitAccountID = $1 AND NOT c.IsDeleted AND (c.IsOwner OR c.IsPrimary)
+  ORDER BY c.IsPrimary DESC, c.ContactID
+$$;

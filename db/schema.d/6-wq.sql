@@ -156,3 +156,24 @@ CREATE TABLE IF NOT EXISTS ClientArchitecturalStageOverrides (OverrideID serial 
   DisplayOrder integer, Excluded boolean NOT NULL DEFAULT false, ModifiedBy integer, IsDeleted boolean NOT NULL DEFAULT false);
 CREATE TABLE IF NOT EXISTS ClientArchitecturalTypeOverrides (OverrideID serial PRIMARY KEY, ProcessID integer, ClientID integer, TypeID integer,
   Excluded boolean NOT NULL DEFAULT false, IsDeleted boolean NOT NULL DEFAULT false);
+
+-- Whether an association uses a knowledge-base category (AssignType 0) or item (1) (frmKBSettings); no row: it does.
+CREATE TABLE IF NOT EXISTS ClientKBAssignments (ClientID integer NOT NULL, AssignType integer NOT NULL, AssignID integer NOT NULL,
+  Assigned boolean NOT NULL DEFAULT true);
+
+-- frmMaintenanceCompany stamps the vendor contacts it marks as the maintenance company's staff.
+-- (VendorContacts stands in 9-payables-columns.sql, which loads later.)
+CREATE TABLE IF NOT EXISTS VendorContacts (VContactID serial PRIMARY KEY);
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS LastModified timestamp;
+ALTER TABLE VendorContacts ADD COLUMN IF NOT EXISTS ModifiedBy integer;
+
+-- When an e-mail report was made (frmEmailReports lists them by date).
+ALTER TABLE EmailReports ADD COLUMN IF NOT EXISTS DateCreated timestamp DEFAULT LOCALTIMESTAMP;
+
+-- The expense account (and cost center) an association books a maintenance company's line item code to (frmProblem's invoice).
+CREATE TABLE IF NOT EXISTS VendorCodeDetails (VendorCodeID serial PRIMARY KEY, VendorID integer, ClientID integer, Code varchar(50),
+  Description varchar(200), ExpenseGLAccountID integer, CostCenterID integer, ModifiedBy integer);
+
+-- An association's amount for, or leaving out of, a stage fee (ArchitecturalFeeOverride).
+CREATE TABLE IF NOT EXISTS ArchitecturalStageFeeOverrides (OverrideID serial PRIMARY KEY, ClientID integer, FeeID integer, Amount numeric(19,4),
+  Included boolean NOT NULL DEFAULT true, ModifiedBy integer, IsDeleted boolean NOT NULL DEFAULT false);

@@ -162,4 +162,129 @@ Public Class WorkQueueJobTests2
         Assert.Equal({21, stage.OverrideID}, {back.NumberOfDays, back.OverrideID})
         Assert.True(back.Excluded)
     End Sub
+
+    ' Violations (frmDXViolationViewer): a violation saved on a home is listed by the viewer's load
+    ' when open violations are asked for, as Open with its home, and not among the closed ones.
+    <Fact>
+    Public Sub ASavedViolation_IsListedByTheViewerByItsStatus()
+        Dim er As String = "", number = "V" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim v As New Common_Objects.Violation() With {.ViolationNumber = number, .ClientID = 1, .GroupID = 1, .UnitID = 1, .UnitAccountID = 1,
+            .ViolationDate = Today, .Description = "Trash cans left out", .Status = AlmeVo.Enums.ViolationStatuses.Open,
+            .MonitoredReasonID = Scalar("EXEC addviolationmonitoredreason 'Owner notified', 1")} ' SaveViolation takes the reason without a default
+        Assert.True(v.Save(er), er)
+        Dim listed = Function(open As Integer, closed As Integer)
+                         Dim ds As New DataSet
+                         Assert.True(mDB.Data.SelectFill("EXEC LoadViolations 0, 0, 1, 0, 0, 0, " & open & ", 0, 0, " & closed & ", 0, 0, NULL, NULL, 1, 0, 0, 0, 1, 0", "V", ds, er), er)
+                         Return ds.Tables("V").Select("ViolationNumber = '" & number & "'")
+                     End Function
+        Dim row = listed(1, 0).Single()
+        Assert.Equal("Open", row("StatusText"))
+        Assert.Equal(1, CInt(row("UnitID")))
+        Assert.Empty(listed(0, 1))
+    End Sub
+
+    ' The knowledge base an association uses (frmKBSettings, frmViolation): an item unchecked for
+    ' one association is no longer assigned to it, and still is to another.
+    <Fact>
+    Public Sub AKnowledgeBaseItemUncheckedForAnAssociation_IsNotAssignedToIt()
+        Dim er As String = ""
+        Assert.True(mDB.Data.ExecuteSQL("EXEC KBClientAssignItem 0, 2, 1", er), er)
+        Dim assigned = Function(client As Integer)
+                           Dim ds As New DataSet
+                           Assert.True(mDB.Data.SelectFill("EXEC LoadClientKBItems 1, " & client, "KBI", ds, er), er)
+                           Return ds.Tables("KBI").Rows.Cast(Of DataRow).Where(Function(r) CBool(r("Assigned"))).
+                               Select(Function(r) New Common_Objects.KBItem(r).ItemName).ToArray()
+                       End Function
+        Assert.Equal({"Lawn not mowed"}, assigned(1))
+        Assert.Equal({"Dead tree", "Lawn not mowed"}, assigned(2))
+        Assert.True(mDB.Data.ExecuteSQL("EXEC KBClientAssignItem 1, 2, 1", er), er)
+        Assert.Equal(2, assigned(1).Length)
+    End Sub
+
+    ' Maintenance (frmDXMaintenanceViewer): a work order saved on a home is listed by the
+    ' viewer's load for that home as Open, and not for another home.
+    <Fact>
+    Public Sub ASavedWorkOrder_IsListedByTheViewerForItsHome()
+        Dim er As String = ""
+        Dim p As New Common_Objects.MaintenanceProblem() With {.ClientID = 1, .GroupID = 1,
+            .RefType = AlmeVo.Enums.ObjectTypes.Unit, .RefID = 2, .ProblemDate = Today, .Description = "Gate hinge broken"}
+        Assert.True(p.Save(er), er)
+        Dim listed = Function(unit As Integer)
+                         Dim ds As New DataSet
+                         Assert.True(mDB.Data.SelectFill("EXEC LoadProblems 3, " & unit & ", 0, 1, 0, 0, 0, 1, 1, 0, 0, 0, 1, NULL, NULL, 1, 0, 0, 0, 0, 0, 0, 1, 0", "P", ds, er), er)
+                         Return ds.Tables("P").Select("ProblemID = " & p.ProblemID)
+                     End Function
+        Assert.Equal("Open", listed(2).Single()("StatusText"))
+        Assert.Empty(listed(3))
+    End Sub
+
+    ' The maintenance company's vendors (frmMaintenanceCompany): a vendor the form marks as the
+    ' maintenance company's is in its list, and leaves it when unmarked.
+    <Fact>
+    Public Sub AVendorMarkedForTheMaintenanceCompany_IsInItsList()
+        Dim er As String = ""
+        Dim mark = Sub(flag As Boolean) Assert.True(mDB.Data.ExecuteSQL("UPDATE Vendors SET MaintenanceCompany = " & If(flag, 1, 0) &
+                                                                      ", LastModified = getdate(), ModifiedBy = 1 WHERE VendorID = 1", er), er)
+        Dim listed = Function()
+                         Dim ds As New DataSet
+                         Assert.True(mDB.Data.SelectFill("EXEC LoadVendorsForMaintenanceCompany", "V", ds, er), er)
+                         Return ds.Tables("V").Select("VendorID = 1").Length
+                     End Function
+        mark(True)
+        Assert.Equal(1, listed())
+        mark(False)
+        Assert.Equal(0, listed())
+    End Sub
+
+    ' Templates (frmSelectDefaultTemplate, frmProblem): a work order template made the
+    ' association's default is among its work order templates, marked as the default, and not
+    ' among its violation templates.
+    <Fact>
+    Public Sub ADefaultWorkOrderTemplate_IsTheAssociationsDefault()
+        Dim er As String = "", name = "Repair notice " & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim id = Scalar("EXEC savetemplate 0, '" & name & "', 0, 'repair.rtf', '2026-01-01', false, 0, false, 0, 0, true, 1, false, 1")
+        Assert.True(mDB.Data.ExecuteSQL("EXEC [SaveDefaultTemplate] 1, " & id & ", false, 1", er), er)
+        Dim forUsage = Function(usage As Integer)
+                           Dim ds As New DataSet
+                           Assert.True(mDB.Data.SelectFill("EXEC LoadTemplatesForClient " & usage & ", 1", "Tmp", ds, er), er)
+                           Return ds.Tables("Tmp").Select("TemplateID = " & id)
+                       End Function
+        Dim row = forUsage(1).Single()
+        Assert.Equal(name, New Common_Objects.Template(row, SharedObjects.Globals.gUsr).Name)
+        Assert.Equal(id, CInt(row("DefaultTemplate")))
+        Assert.Empty(forUsage(0))
+    End Sub
+
+    ' E-mail reports (042 frmEmailReports, the bounce report): a report of sent statements is among
+    ' the statement reports and its page reads back through its own load.
+    <Fact>
+    Public Sub ASavedEmailReport_IsListedAndReadBack()
+        Dim er As String = "", subject = "Statements " & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim cp As New CaliberData.ConnectionParameters(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, SharedObjects.Globals.gUsr)
+        Dim r As New CommonClasses.EmailAlertReportHelper(AlmeVo.Enums.EmailReportTypes.StatementEmails, True, True, "[]", "[]", 0, subject, "", False, "<p>3 sent</p>", "")
+        Assert.True(r.Save(cp, er), er)
+        Dim ds As New DataSet
+        Assert.True(mDB.Data.SelectFill("EXEC [LoadEmailReports] 1", "Reports", ds, er), er)
+        Dim listed = ds.Tables("Reports").Rows.Cast(Of DataRow).Select(Function(d) New CommonClasses.EmailAlertReportHelper(d)).Single(Function(x) x.Subject = subject)
+        listed.HTML = Nothing
+        listed.LoadReportData(cp)
+        Assert.Equal("<p>3 sent</p>", listed.HTML)
+    End Sub
+
+    ' Time tracking (frmTimeEntries): a saved time entry is listed by the work log under the
+    ' grid's column names and reads back into a time entry.
+    <Fact>
+    Public Sub ASavedTimeEntry_IsListedInTheWorkLog()
+        Dim er As New Text.StringBuilder(), msg As String = "", text = "Board meeting " & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim t As New MCBClasses.TimeTracking.TimeEntry() With {.ClientID = 1, .TimeSpan = 3725, .EntryDate = Today, .WorkUserID = 1,
+            .Description = text, .IsBillable = True, .Status = "Open"}
+        Assert.True(t.Save(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, SharedObjects.Globals.gUsr, er), er.ToString())
+        Dim ds As New DataSet
+        Assert.True(mDB.Data.ExecuteSPFill("[TT_GetTimeEntries]", "TE", ds, msg), msg)
+        Dim row = ds.Tables("TE").Rows.Cast(Of DataRow).Single(Function(r) CStr(r("Description")) = text)
+        Assert.Equal("01:02:05", row("Time (hh:mm:ss)"))
+        Assert.Contains("IsBillable", ds.Tables("TE").Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName))
+        Dim back As New MCBClasses.TimeTracking.TimeEntry(row)
+        Assert.Equal({"Willow Creek HOA", "Open"}, {back.ClientName, back.Status})
+    End Sub
 End Class
