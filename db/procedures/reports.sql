@@ -202,7 +202,9 @@ LANGUAGE sql STABLE AS $$
 $$;
 
 -- frmManageReportGroups: "EXEC [LoadReportGroupReports] <ClientID>" -> the reports placed in groups for that
--- client (0: the master groups), with the report type (a built-in report -ID, a definition its BaseType).
+-- client (0: the master groups): its own rows, and the master group's reports it has no row for (a row marked
+-- Removed takes a master report out for the client), with the report type (a built-in report -ID, a definition
+-- its BaseType).
 CREATE OR REPLACE FUNCTION LoadReportGroupReports(p_ClientID integer)
 RETURNS TABLE (ReportGroupReportsID integer, ReportGroupID integer, ReportID integer, ClientID integer, DisplayIndex integer,
   ReportTypeID integer, Alias varchar, Removed boolean)
@@ -211,7 +213,12 @@ LANGUAGE sql STABLE AS $$
          CASE WHEN r.ReportID < 0 THEN -r.ReportID ELSE (SELECT d.BaseType FROM UserReportDefinitions d WHERE d.ID = r.ReportID) END,
          r.Alias, r.Removed
   FROM ReportGroup_Reports r JOIN ReportGroups g ON g.ReportGroupID = r.ReportGroupID AND NOT g.IsDeleted
-  WHERE r.ClientID = $1 AND NOT r.IsDeleted AND NOT r.Removed ORDER BY r.ReportGroupID, r.DisplayIndex
+  WHERE NOT r.IsDeleted AND NOT r.Removed
+    AND (r.ClientID = $1
+      OR (r.ClientID = 0 AND NOT EXISTS (SELECT 1 FROM ReportGroup_Reports c WHERE c.ClientID = $1 AND $1 <> 0
+                                          AND c.ReportGroupID = r.ReportGroupID AND c.ReportID = r.ReportID AND NOT c.IsDeleted)))
+    AND ($1 <> 0 OR r.ClientID = 0)
+  ORDER BY r.ReportGroupID, r.DisplayIndex
 $$;
 
 -- frmManageReportGroups: "EXEC [LoadReportParams] <ClientID>" -> the client's report options.
