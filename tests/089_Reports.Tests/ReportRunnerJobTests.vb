@@ -46,8 +46,8 @@ Public Class ReportRunnerJobTests
         Assert.True(rg.Save(er), er)
         RunSta(Sub()
                     Using f As New Reports.frmManageReportGroups(0, "", False, "", CType(-1, AlmeVo.Enums.CaliberMainModules))
-                        Dim groups = CType(Control(f, "cmbGroups").Items, IEnumerable).Cast(Of Reports.ReportGroup)()
-                        Dim g = groups.Single(Function(x) x.ReportGroupID = rg.ReportGroupID)
+                        Dim listed = Groups(f)
+                        Dim g = listed.Single(Function(x) x.ReportGroupID = rg.ReportGroupID)
                         Assert.Equal(-2, Assert.Single(g.ChildReports.Cast(Of Reports.ChildReportGroup)()).ReportID)
                     End Using
                 End Sub)
@@ -63,6 +63,33 @@ Public Class ReportRunnerJobTests
         Assert.Contains("Assessment Income", report.mHTML)
         Assert.Contains("Awaiting Validation", report.mHTML)
     End Sub
+
+    ' A client's report groups (frmManageReportGroups for an association): the master group's reports are listed for it,
+    ' and its delivery settings saved with SaveOverride are read back when the form opens again.
+    <Fact>
+    Public Sub AClientsGroupSettings_AreReadBackWithTheMasterGroupsReports()
+        Dim er As String = ""
+        RunSta(Sub()
+                   Using f As New Reports.frmManageReportGroups(1, "Willow Creek HOA", False, "", CType(-1, AlmeVo.Enums.CaliberMainModules))
+                       Dim g = Groups(f).Single(Function(x) x.ReportGroupName = "Monthly Board Package")
+                       Assert.Equal(2, g.ChildReports.Count)
+                       g.SendEmail = True
+                       g.EmailAddresses = "board@willowcreek.example"
+                       g.Changed = True
+                       Assert.True(g.SaveOverride(1, er), er)
+                   End Using
+                   Using f As New Reports.frmManageReportGroups(1, "Willow Creek HOA", False, "", CType(-1, AlmeVo.Enums.CaliberMainModules))
+                       Dim g = Groups(f).Single(Function(x) x.ReportGroupName = "Monthly Board Package")
+                       Assert.True(g.SendEmail)
+                       Assert.Equal("board@willowcreek.example", g.EmailAddresses)
+                       Assert.Equal({-2, -7}, g.ChildReports.Cast(Of Reports.ChildReportGroup)().Select(Function(c) c.ReportID).OrderByDescending(Function(i) i).ToArray())
+                   End Using
+               End Sub)
+    End Sub
+
+    Private Shared Function Groups(f As Reports.frmManageReportGroups) As IEnumerable(Of Reports.ReportGroup)
+        Return CType(Control(f, "cmbGroups").Items, IEnumerable).Cast(Of Reports.ReportGroup)()
+    End Function
 
     ' Owner ledgers (OwnerLedgerOutput), transaction accounts combined: each current account of the sample book gets its
     ' ledger with its transactions.
