@@ -65,15 +65,15 @@ Public Class PrePaidReport
 
                 Dim builtSQL As String = ""
                 mDS = New DataSet
-                builtSQL = "EXEC  [GetPrepaidAccountBalances] " & iNull(ClientID) & ", " & bNull(mIncludeCurrent) & "," _
-                    & bNull(mIncludePrior) & "," & dNull(New Date(mASOfDate.Year, mASOfDate.Month, mASOfDate.Day, 23, 59, 59))
+                builtSQL = "EXEC  [GetPrepaidAccountBalances] " & iNull(ClientID) & ", " & bNull(mIncludeCurrent, 1) & "," _
+                    & bNull(mIncludePrior, 1) & "," & dNull(New Date(mASOfDate.Year, mASOfDate.Month, mASOfDate.Day, 23, 59, 59), 1)
 
                 If DT.SelectFill(builtSQL, "total", mDS, erMsg) = False Then
                     Return False
                 End If
 
-                builtSQL = "EXEC [GetPrepaidRefundBalance] " & iNull(ClientID) & ", " & bNull(mIncludeCurrent) & "," _
-                    & bNull(mIncludePrior) & "," & dNull(New Date(mASOfDate.Year, mASOfDate.Month, mASOfDate.Day, 23, 59, 59))
+                builtSQL = "EXEC [GetPrepaidRefundBalance] " & iNull(ClientID) & ", " & bNull(mIncludeCurrent, 1) & "," _
+                    & bNull(mIncludePrior, 1) & "," & dNull(New Date(mASOfDate.Year, mASOfDate.Month, mASOfDate.Day, 23, 59, 59), 1)
 
                 If DT.SelectFill(builtSQL, "refundbalance", mDS, erMsg) = False Then
                     Return False

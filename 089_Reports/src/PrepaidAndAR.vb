@@ -110,7 +110,7 @@ Public Class PrepaidAndAR
         ' This procedure takes the current-owner flag before the prior-owner flag, the reverse of
         ' the call above. Keep the argument order matched to each procedure.
         SQL = "EXEC  [GetPrepaidAccountBalances] " & xNullFunctions.iNull(ClientID, 0, True) & ", " & xNullFunctions.bNull(
-          mIncludeCurrent, 1, True) & "," & xNullFunctions.bNull(mIncludePrior, 1, True) & "," & xNullFunctions.dNull(mASOfDate)
+          mIncludeCurrent, 1, True) & "," & xNullFunctions.bNull(mIncludePrior, 1, True) & "," & xNullFunctions.dNull(mASOfDate, 1)
 
         If Not DT.SelectFill(SQL, "prepaid", mDS, erMsg) Then
           Return False
