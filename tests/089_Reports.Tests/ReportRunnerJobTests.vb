@@ -64,6 +64,22 @@ Public Class ReportRunnerJobTests
         Assert.Contains("Awaiting Validation", report.mHTML)
     End Sub
 
+    ' The prepaid report (PrePaidReport): an account paid ahead (a payment above its charges) is listed with its credit.
+    <Fact>
+    Public Sub ThePrepaidReport_ListsAnAccountPaidAhead()
+        Dim er As String = ""
+        Assert.True(mDB.Data.ExecuteSQL("INSERT INTO ARTransactions (ClientID, UnitAccountID, TAcctID, PostingCodeID, PostingDate, Amount, Description) " &
+                                        "VALUES (1, 1, 1, 3, '2026-02-01', -40, 'Payment')", er), er)
+        Try
+            Dim report As New Reports.PrePaidReport(ReportRun.Cp(), 1, "Prepaid", "Willow Creek HOA", #12/31/2026#, False)
+            Assert.True(report.RunReport(er), er)
+            Assert.Contains("WCH-0001", report.mHTML)
+            Assert.DoesNotContain("WCH-0003", report.mHTML)
+        Finally
+            mDB.Data.ExecuteSQL("DELETE FROM ARTransactions WHERE PostingDate = '2026-02-01' AND Amount = -40", er)
+        End Try
+    End Sub
+
     ' A client's report groups (frmManageReportGroups for an association): the master group's reports are listed for it,
     ' and its delivery settings saved with SaveOverride are read back when the form opens again.
     <Fact>
