@@ -480,14 +480,6 @@ RETURNS TABLE (ContactID integer, UnitAccountID integer, Recipient varchar, Firs
   RecipientOtherPhone varchar, RecipientIsRenter boolean, Username varchar, Password varchar, IsOwner boolean, DeliveryMethod integer)
 LANGUAGE sql STABLE AS $$ SELECT * FROM rprt_letter_recipients($1) $$;
 
--- "EXEC GetArchitecturalLetterRecipients <UnitAccountID>" -> the account's letter recipients.
-CREATE OR REPLACE FUNCTION GetArchitecturalLetterRecipients(UnitAccountID integer)
-RETURNS TABLE (ContactID integer, UnitAccountID integer, Recipient varchar, FirstName1 varchar, LastName1 varchar, InCareOf varchar,
-  MailingUnitNumber varchar, MailingAddress1 varchar, MailingAddress2 varchar, MailingCity varchar, MailingState varchar, MailingZip varchar,
-  MailingCountry varchar, RecipientEmail varchar, RecipientHomePhone varchar, RecipientCellPhone varchar, RecipientWorkPhone varchar,
-  RecipientOtherPhone varchar, RecipientIsRenter boolean, Username varchar, Password varchar, IsOwner boolean, DeliveryMethod integer)
-LANGUAGE sql STABLE AS $$ SELECT * FROM rprt_letter_recipients($1) $$;
-
 -- "EXEC GetDelinquencyLetterRecipients <UnitAccountID>" -> the account's letter recipients.
 CREATE OR REPLACE FUNCTION GetDelinquencyLetterRecipients(UnitAccountID integer)
 RETURNS TABLE (ContactID integer, UnitAccountID integer, Recipient varchar, FirstName1 varchar, LastName1 varchar, InCareOf varchar,

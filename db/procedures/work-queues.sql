@@ -2187,54 +2187,14 @@ $$;
 -- frmProblem: "EXEC LoadTimeMaterialsEntries <ProblemID>" -> the work order's time and material entries with their category.
 CREATE OR REPLACE FUNCTION LoadTimeMaterialsEntries(p_ProblemID integer)
 RETURNS TABLE (TMID integer, ProblemID integer, Type integer, RefID integer, PartNumber varchar, Name varchar, Description text, Quantity numeric,
-  UnitCost numeric, SalesTax numeric, TotalCost numeric, Date timestamp, Location varchar, CategoryID integer, Category varchar, Invoiced boolean)
+  UnitCost numeric, SalesTax boolean, TotalCost numeric, Date timestamp, Location varchar, CategoryID integer, Category varchar, Invoiced boolean)
 LANGUAGE sql STABLE AS $$
   SELECT t.TMID, t.ProblemID, t.Type, t.RefID, t.PartNumber::varchar, t.Name::varchar, t.Description::text, t.Quantity::numeric, t.UnitCost::numeric,
-    t.SalesTax::numeric, t.TotalCost::numeric, t.Date::timestamp, t.Location::varchar, t.CategoryID, c.Category::varchar, coalesce(t.Invoiced, false)
+    coalesce(t.SalesTax, false), t.TotalCost::numeric, t.Date::timestamp, t.Location::varchar, t.CategoryID, c.Category::varchar, coalesce(t.Invoiced, false)
   FROM TimeMaterialEntries t LEFT JOIN MaintenanceCategories c ON c.CategoryID = t.CategoryID
   WHERE t.ProblemID = $1 AND NOT coalesce(t.IsDeleted, false) ORDER BY t.Date, t.TMID
 $$;
 
--- The maintenance company's lists: "EXEC LoadMaintenanceCompanyCategories" (CategoryID, Category, LineItemCode), "EXEC
--- LoadMaintenanceCompanyLocations" (the tax locations: MLocID, Location, SalesTax), "EXEC LoadMaterials", "EXEC LoadTimeTypes".
-CREATE OR REPLACE FUNCTION LoadMaintenanceCompanyCategories() RETURNS SETOF MaintenanceCategories
-LANGUAGE sql STABLE AS $$ SELECT * FROM MaintenanceCategories c WHERE NOT c.IsDeleted ORDER BY c.Category $$;
-CREATE OR REPLACE FUNCTION LoadMaintenanceCompanyLocations() RETURNS SETOF MaintenanceLocations
-LANGUAGE sql STABLE AS $$ SELECT * FROM MaintenanceLocations l WHERE NOT l.IsDeleted ORDER BY l.Location $$;
-CREATE OR REPLACE FUNCTION LoadMaterials() RETURNS SETOF Materials
-LANGUAGE sql STABLE AS $$ SELECT * FROM Materials m WHERE NOT m.IsDeleted ORDER BY m.PartNumber, m.MaterialID $$;
-CREATE OR REPLACE FUNCTION LoadTimeTypes() RETURNS SETOF TimeTypes
-LANGUAGE sql STABLE AS $$ SELECT * FROM TimeTypes t WHERE NOT t.IsDeleted ORDER BY t.Name $$;
-
--- frmVendors, frmMaintenanceCompany: "EXEC LoadVendorsShort <level: -1 all, 0 division, 1 association>, <its ID>" -> the vendors
--- (assigned to the division or association).
-CREATE OR REPLACE FUNCTION LoadVendorsShort(p_Level integer, p_RefID integer)
-RETURNS TABLE (VendorID integer, CompanyName varchar, DBA varchar, Location varchar, PrimaryContactName varchar, Phone varchar, MaintenanceCompany boolean)
-LANGUAGE sql STABLE AS $$
-  SELECT v.VendorID, v.CompanyName::varchar, v.DBA::varchar, v.Location::varchar, v.PrimaryContactName::varchar, v.Phone::varchar,
-    coalesce(v.MaintenanceCompany, false)
-  FROM Vendors v
-  WHERE NOT v.IsDeleted AND (coalesce($1, -1) = -1 OR EXISTS (SELECT 1 FROM VendorAssignments a WHERE a.VendorID = v.VendorID AND a.RefType = $1
-                                                               AND a.RefID = $2 AND NOT coalesce(a.DoNotAllow, false)))
-  ORDER BY v.CompanyName, v.Location
-$$;
-
--- frmMaintenanceCompany: "EXEC LoadVendorsForMaintenanceCompany" -> the vendors marked as the maintenance company's.
-CREATE OR REPLACE FUNCTION LoadVendorsForMaintenanceCompany()
-RETURNS TABLE (VendorID integer, CompanyName varchar, DBA varchar, Location varchar, PrimaryContactName varchar, Phone varchar, MaintenanceCompany boolean)
-LANGUAGE sql STABLE AS $$ SELECT * FROM LoadVendorsShort(-1, 0) v WHERE v.MaintenanceCompany $$;
-
--- frmMaintenanceCompany: "EXEC LoadVendorContacts <VendorID>" -> the vendor's contacts; "EXEC LoadVendorContactsForMaintenanceCompany
--- <VendorID>" -> those marked as the maintenance company's staff; frmMCTime: "EXEC LoadVendorContactsForAllMaintenanceCompanies" ->
--- the staff of every maintenance company vendor (with their hourly rate).
-CREATE OR REPLACE FUNCTION LoadVendorContacts(p_VendorID integer) RETURNS SETOF VendorContacts
-LANGUAGE sql STABLE AS $$
-  SELECT * FROM VendorContacts c WHERE c.VendorID = $1 AND NOT coalesce(c.IsDeleted, false) ORDER BY c.IsPrimary DESC, c.Name
-$$;
-CREATE OR REPLACE FUNCTION LoadVendorContactsForMaintenanceCompany(p_VendorID integer) RETURNS SETOF VendorContacts
-LANGUAGE sql STABLE AS $$
-  SELECT * FROM VendorContacts c WHERE c.VendorID = $1 AND coalesce(c.MaintenanceCompany, false) AND NOT coalesce(c.IsDeleted, false) ORDER BY c.Name
-$$;
 CREATE OR REPLACE FUNCTION LoadVendorContactsForAllMaintenanceCompanies() RETURNS SETOF VendorContacts
 LANGUAGE sql STABLE AS $$
   SELECT c.* FROM VendorContacts c JOIN Vendors v ON v.VendorID = c.VendorID AND coalesce(v.MaintenanceCompany, false) AND NOT v.IsDeleted
@@ -2261,41 +2221,7 @@ LANGUAGE sql STABLE AS $$
   ORDER BY t.Name
 $$;
 
--- frmTemplatesCE (the assignment tree): "EXEC LoadChildClients <ObjectType: 0 division, else all>, <its ID>" -> the associations under
--- it (Children: its groups and homes, GroupChildren: its groups); "EXEC LoadGroups <ObjectType: 1 association, 2 group>, <its ID>" ->
--- the association's top groups or the group's sub-groups (Children: their sub-groups).
-CREATE OR REPLACE FUNCTION LoadChildClients(p_ObjectType integer, p_ID integer)
-RETURNS TABLE (ClientID integer, ClientName varchar, DivisionID integer, Inactive boolean, Children integer, GroupChildren integer)
-LANGUAGE sql STABLE AS $$
-  SELECT c.ClientID, c.ClientName::varchar, c.DivisionID, c.InActive,
-    ((SELECT count(*) FROM Groups g WHERE g.ClientID = c.ClientID AND NOT coalesce(g.IsDeleted, false))
-     + (SELECT count(*) FROM Units u WHERE u.ClientID = c.ClientID AND NOT u.IsDeleted))::integer,
-    (SELECT count(*) FROM Groups g WHERE g.ClientID = c.ClientID AND NOT coalesce(g.IsDeleted, false))::integer
-  FROM Clients c WHERE NOT c.IsDeleted AND (coalesce($1, -1) <> 0 OR c.DivisionID = $2) ORDER BY c.ClientName
-$$;
-CREATE OR REPLACE FUNCTION LoadGroups(p_ObjectType integer, p_ID integer)
-RETURNS TABLE (GroupID integer, ID integer, ClientID integer, GroupName varchar, ParentID integer, Children integer)
-LANGUAGE sql STABLE AS $$
-  SELECT g.GroupID, g.GroupID, g.ClientID, g.GroupName::varchar, g.ParentID,
-    (SELECT count(*) FROM Groups s WHERE s.ParentID = g.GroupID AND s.ParentType = 2 AND NOT coalesce(s.IsDeleted, false))::integer
-  FROM Groups g
-  WHERE NOT coalesce(g.IsDeleted, false)
-    AND CASE WHEN $1 = 2 THEN g.ParentID = $2 AND g.ParentType = 2
-             ELSE g.ClientID = $2 AND NOT (coalesce(g.ParentType, 0) = 2 AND coalesce(g.ParentID, 0) > 0) END
-  ORDER BY g.GroupName
-$$;
-
 -- ===== E-mail recipients (frmSelectEmailRecipientType, the report viewer's e-mail) =====
-
--- "EXEC LoadClientContactGroups <ClientID>, <DivisionID>" -> the association's contact groups (ClientID 0: those of the division's
--- associations; 0 for both: all).
-CREATE OR REPLACE FUNCTION LoadClientContactGroups(p_ClientID integer, p_DivisionID integer) RETURNS TABLE (GroupID integer, ClientID integer, GroupName varchar)
-LANGUAGE sql STABLE AS $$
-  SELECT g.GroupID, g.ClientID, g.GroupName::varchar FROM ContactGroups g
-  WHERE NOT g.IsDeleted AND (CASE WHEN coalesce($1, 0) > 0 THEN g.ClientID = $1
-                                  WHEN coalesce($2, 0) > 0 THEN g.ClientID IN (SELECT c.ClientID FROM Clients c WHERE c.DivisionID = $2) ELSE true END)
-  ORDER BY g.GroupName, g.GroupID
-$$;
 
 -- frmSelectEmailRecipientType: "[LoadClientContactGroupIDs] @DivisionID, @ClientID, @GroupName" -> the contact groups of that name
 -- (of the association, or of the division's associations when ClientID is 0).
@@ -2341,16 +2267,6 @@ LANGUAGE sql STABLE AS $$
   WHERE ct.ContactID = $1
 $$;
 
--- frmEmailReports: "[LoadEmailReports] @ReportType" -> the reports of sent e-mail of the kind (newest first); EmailAlertReportHelper:
--- "[LoadEmailReportDataByID] @ReportID" -> one report's page and its lists of sent and failed addresses.
-CREATE OR REPLACE FUNCTION LoadEmailReports(p_ReportType integer)
-RETURNS TABLE (ReportID integer, ReportType integer, HasSuccessful boolean, HasFailures boolean, HTML text, JsonSuccessful text, JsonFailure text,
-  AlertID integer, Subject text, CampaignID text, CampaignIdInHeader boolean, DateCreated timestamp, "User" text)
-LANGUAGE sql STABLE AS $$
-  SELECT r.ReportID, r.ReportType, coalesce(r.HasSuccess, false), coalesce(r.HasFailure, false), r.HTML, r.JsonSuccessful, r.JsonFailure, r.AlertID,
-    r.Subject, r.CampaignID, coalesce(r.CampaignIdInHeader, false), r.DateCreated, ''::text
-  FROM EmailReports r WHERE r.ReportType = $1 AND NOT r.IsDeleted ORDER BY r.DateCreated DESC, r.ReportID DESC
-$$;
 CREATE OR REPLACE FUNCTION LoadEmailReportDataByID(p_ReportID integer) RETURNS TABLE (ReportID integer, HTML text, JsonSuccessful text, JsonFailure text)
 LANGUAGE sql STABLE AS $$ SELECT r.ReportID, r.HTML, r.JsonSuccessful, r.JsonFailure FROM EmailReports r WHERE r.ReportID = $1 $$;
 
@@ -2500,26 +2416,6 @@ BEGIN
     VALUES (p_ClientID, p_FeeID, p_Amount, coalesce(p_Include, true), coalesce(p_IsDeleted, false), p_UserID) RETURNING OverrideID INTO NewID;
   END IF;
 END $$;
-
--- "EXEC [LoadAllClientDelinquencyStageFeeOverrides] <ClientID>" -> the association's stage fee overrides with their stage
--- (StageID, FeeID, Included, Amount).
-CREATE OR REPLACE FUNCTION LoadAllClientDelinquencyStageFeeOverrides(p_ClientID integer)
-RETURNS TABLE (OverrideID integer, StageID integer, FeeID integer, Included boolean, Amount numeric)
-LANGUAGE sql STABLE AS $$
-  SELECT o.OverrideID, f.StageID, o.FeeID, o.Included, o.Amount FROM ArchitecturalStageFeeOverrides o JOIN ArchitecturalStageFees f ON f.FeeID = o.FeeID
-  WHERE o.ClientID = $1 AND NOT o.IsDeleted ORDER BY f.StageID, o.FeeID
-$$;
-
--- "EXEC LoadClientDelinquencyOverrides <ClientID>" -> the association's own stage settings, with the template's name.
-CREATE OR REPLACE FUNCTION LoadClientDelinquencyOverrides(p_ClientID integer)
-RETURNS TABLE (OverrideID integer, StageID integer, ClientID integer, ProcessID integer, Excluded boolean, AssessFine boolean, FollowUpDays integer,
-  IncludeCoupon boolean, SendLetter boolean, OverrideMailMatrix boolean, SendStatement boolean, StatementHold boolean, TemplateID integer, TemplateName varchar)
-LANGUAGE sql STABLE AS $$
-  SELECT o.OverrideID, o.StageID, o.ClientID, o.ProcessID, o.Excluded, o.AssessFine, o.FollowUpDays, o.IncludeCoupon, o.SendLetter, o.OverrideMailMatrix,
-    o.SendStatement, o.StatementHold, o.TemplateID, t.Name::varchar
-  FROM DelinquencyOverrides o LEFT JOIN Templates t ON t.TemplateID = o.TemplateID
-  WHERE o.ClientID = $1 AND NOT coalesce(o.IsDeleted, false) ORDER BY o.StageID
-$$;
 
 -- ArchitecturalProcessing: "EXEC GetArchitecturalLetterRecipients <UnitAccountID>" -> the account's owners who get its letters, each
 -- with how (DeliveryMethod 1 mail, 2 e-mail, 3 both: the contact's mailing matrix setting for the architectural correspondence, mail
