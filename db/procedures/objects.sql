@@ -1711,10 +1711,10 @@ $$;
 -- transaction accounts with the client's link (LinkIsDeleted, IsDefault) and how many entries use each.
 CREATE OR REPLACE FUNCTION LoadClientTransactionAccounts(p_ClientID integer) RETURNS TABLE (TAcctID integer, TAcctName varchar, Description text,
   DefaultLinkToClient boolean, InterestBearing boolean, Interest numeric, ACHOutputAccount boolean, SecDeposit boolean, IsCorpAcctTA boolean,
-  IsDefault boolean, LinkIsDeleted boolean, TransCount integer)
+  IsDefault boolean, LinkID integer, LinkIsDeleted boolean, TransCount integer)
 LANGUAGE sql STABLE AS $$
   SELECT t.TAcctID, t.TAcctName::varchar, t.Description::text, t.DefaultLinkToClient, t.InterestBearing, t.Interest, t.ACHOutputAccount, t.SecDeposit,
-         t.IsCorpAcctTA, coalesce(l.IsDefault, false), l.IsDeleted,
+         t.IsCorpAcctTA, coalesce(l.IsDefault, false), l.LinkID, l.IsDeleted,
          (SELECT count(*)::integer FROM ARTransactions a WHERE a.ClientID = $1 AND a.TAcctID = t.TAcctID AND NOT a.IsDeleted)
   FROM TransactionAccounts t JOIN LinkClientToTransactionAccount l ON l.TAcctID = t.TAcctID AND l.ClientID = $1
   WHERE NOT t.IsDeleted ORDER BY t.TAcctName
@@ -3392,11 +3392,13 @@ LANGUAGE sql STABLE AS $$
   SELECT * FROM LoadBillingRecordTransactionItems($1, $2, $3, NULL, 0, $4, 0)
 $$;
 
--- BillingRecord: "EXEC LoadUnitBillingRecordItemFields <ClientID>" -> each home's billing values.
+-- BillingRecord: "EXEC LoadUnitBillingRecordItemFields <ClientID>" -> each home's billing values, with its unit billing parameters (ParameterID, ParameterValue).
 CREATE OR REPLACE FUNCTION LoadUnitBillingRecordItemFields(p_ClientID integer) RETURNS TABLE (UnitID integer, BillableSQFT integer, BillingValue numeric,
-  PercentOwnership numeric, PercentOther numeric)
+  PercentOwnership numeric, PercentOther numeric, ParameterID integer, ParameterValue numeric)
 LANGUAGE sql STABLE AS $$
-  SELECT u.UnitID, u.BillableSQFT, u.BillingValue, u.PercentOwnership, u.PercentOther FROM Units u WHERE u.ClientID = $1 AND NOT u.IsDeleted ORDER BY u.UnitID
+  SELECT u.UnitID, u.BillableSQFT, u.BillingValue, u.PercentOwnership, u.PercentOther, d.ParameterID, d.ParameterValue
+  FROM Units u LEFT JOIN UnitBillingParameterDetails d ON d.UnitID = u.UnitID
+  WHERE u.ClientID = $1 AND NOT u.IsDeleted ORDER BY u.UnitID, d.ParameterID
 $$;
 
 -- CommonFunctions.IsBankUnion: "EXEC IsBankUnion <AccountID>" -> true when the account's bank is integrated as
