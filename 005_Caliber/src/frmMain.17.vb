@@ -51,7 +51,7 @@ Partial Public Class frmMain
         vE = ""
         Dim vFilePath = ""
         Dim mds As New DataSet
-        vSQL = "EXEC GetOutgoingACHClientsPerBank " & xNullFunctions.iNull(vBank.BankID) & "," & xNullFunctions.dNull(vStartDate)
+        vSQL = "EXEC GetOutgoingACHClientsPerBank " & xNullFunctions.iNull(vBank.BankID) & "," & xNullFunctions.dNull(vStartDate, 1)
         If Not DT.SelectFill(vSQL, "Clients", mds, vE) Then
           MsgBox(vE, MsgBoxStyle.Exclamation, gBrandName)
           Exit Sub

@@ -108,11 +108,11 @@ Partial Public Class BudgetComparisonReport
                 mFYStartDate = dDate
                 ' YTD actuals run from the fiscal year start to the posting end, not from the
                 ' posting start.
-                sCmd = "EXEC [LoadReportingAccountBalancesByRange] " & xNullFunctions.iNull(ClientID) & "," & xNullFunctions.dNull(dDate) & "," & xNullFunctions.dNull(mPostingEnd)
+                sCmd = "EXEC [LoadReportingAccountBalancesByRange] " & xNullFunctions.iNull(ClientID) & "," & xNullFunctions.dNull(dDate, 1) & "," & xNullFunctions.dNull(mPostingEnd, 1)
 
                 If Not DT.SelectFill(sCmd, "ytdBalances", mDSBalances, erMsg) Then Return False
 
-                sCmd = "EXEC [LoadReportingAccountBalancesByRange] " & xNullFunctions.iNull(ClientID) & "," & xNullFunctions.dNull(mPostingStart) & "," & xNullFunctions.dNull(mPostingEnd)
+                sCmd = "EXEC [LoadReportingAccountBalancesByRange] " & xNullFunctions.iNull(ClientID) & "," & xNullFunctions.dNull(mPostingStart, 1) & "," & xNullFunctions.dNull(mPostingEnd, 1)
 
                 If Not DT.SelectFill(sCmd, "Balances", mDSBalances, erMsg) Then Return False
 

@@ -55,6 +55,13 @@ Public Class FinancialReportsJobTests
         Assert.Contains("$5,400.00", html)
     End Sub
 
+    ' The full budget comparison sends its year-to-date and period ranges as dates the data host reads.
+    <Fact>
+    Public Sub BudgetComparisonReport_ShowsTheMonthsBudget()
+        Dim html = Run(New Reports.BudgetComparisonReport(mCP, 1, "Willow Creek HOA", "Budget Comparison", #1/1/2026#, #1/31/2026#, "Net Income", True, Reports.BudgetComparisonReport.VarianceTypes.Amount))
+        Assert.Contains("$450.00", html)
+    End Sub
+
     ' Without an approved budget for the fiscal year the comparison is refused.
     <Fact>
     Public Sub BudgetComparison_WithoutAnApprovedBudget_IsRefused()
