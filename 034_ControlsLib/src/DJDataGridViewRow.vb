@@ -10,12 +10,17 @@ Public Class DJDataGridViewRow
 
     ''' <summary>
     ''' CellContent is stored before the casts, so it is kept even if they or CreateRow throw. Every
-    ''' exception is swallowed. obj must be a DJDataGridView and obj2 an Object array.
+    ''' exception is swallowed. obj is a DJDataGridView (or a plain DataGridView, whose row cells
+    ''' are made here) and obj2 an Object array.
     ''' </summary>
     Public Sub CreateCells(ByVal obj As Object, ByVal obj2 As Object)
         Try
             mCellContent = obj2
-            CType(obj, DJDataGridView).CreateRow(CType(obj2, Object()), Me)
+            If TypeOf obj Is DJDataGridView Then
+                CType(obj, DJDataGridView).CreateRow(CType(obj2, Object()), Me)
+            Else
+                MyBase.CreateCells(CType(obj, DataGridView), CType(obj2, Object()))
+            End If
         Catch ex As System.Exception
         End Try
     End Sub

@@ -35,7 +35,7 @@ Public Class PaymentsJobTests2
         Exec("DELETE FROM DelinquencyStages; DELETE FROM DelinquencyProcesses WHERE ProcessID = 902; " &
              "INSERT INTO DelinquencyProcesses (ProcessID, ProcessName) VALUES (902, 'Collections'); " &
              "INSERT INTO DelinquencyStages (StageID, ProcessID, StageName, StageCode, DisplayOrder) VALUES (9021, 902, 'Reminder', 'R', 1), (9022, 902, 'Demand Letter', 'D', 2)")
-        Dim names = Function(f As Form) CType(f.GetType().GetField("_dgStages", Any).GetValue(f), DataGridView).Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(CType(r.Tag, DataRow)("StageName"))).ToArray()
+        Dim names = Function(f As Form) CType(f.GetType().GetField("_dgStages", Any).GetValue(f), DataGridView).Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value)).ToArray()
         Sta.Run(Sub()
                     Using f As New Delinquency.frmConfigDelinquencyStageOrder()
                         Assert.Equal({"Reminder", "Demand Letter"}, names(f))
