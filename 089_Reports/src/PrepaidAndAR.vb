@@ -101,7 +101,7 @@ Public Class PrepaidAndAR
               xNullFunctions.iNull(ClientID, 0, True) & "," &
               xNullFunctions.bNull(mIncludePrior, 1, True) & "," &
               xNullFunctions.bNull(mIncludeCurrent, 1, True) & "," &
-              xNullFunctions.dNull(mASOfDate) & ", " &
+              xNullFunctions.dNull(mASOfDate, 1) & ", " &
               xNullFunctions.bNull(False, 1, True)
         If Not DT.SelectFill(SQL, "total", mDS, erMsg) Then
           Return False

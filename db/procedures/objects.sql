@@ -1711,10 +1711,10 @@ $$;
 -- transaction accounts with the client's link (LinkIsDeleted, IsDefault) and how many entries use each.
 CREATE OR REPLACE FUNCTION LoadClientTransactionAccounts(p_ClientID integer) RETURNS TABLE (TAcctID integer, TAcctName varchar, Description text,
   DefaultLinkToClient boolean, InterestBearing boolean, Interest numeric, ACHOutputAccount boolean, SecDeposit boolean, IsCorpAcctTA boolean,
-  IsDefault boolean, LinkID integer, LinkIsDeleted boolean, TransCount integer)
+  IsDefault boolean, LinkID integer, LinkIsDeleted boolean, SystemTAcctID varchar, TransCount integer)
 LANGUAGE sql STABLE AS $$
   SELECT t.TAcctID, t.TAcctName::varchar, t.Description::text, t.DefaultLinkToClient, t.InterestBearing, t.Interest, t.ACHOutputAccount, t.SecDeposit,
-         t.IsCorpAcctTA, coalesce(l.IsDefault, false), l.LinkID, l.IsDeleted,
+         t.IsCorpAcctTA, coalesce(l.IsDefault, false), l.LinkID, l.IsDeleted, t.SystemTAcctID::varchar,
          (SELECT count(*)::integer FROM ARTransactions a WHERE a.ClientID = $1 AND a.TAcctID = t.TAcctID AND NOT a.IsDeleted)
   FROM TransactionAccounts t JOIN LinkClientToTransactionAccount l ON l.TAcctID = t.TAcctID AND l.ClientID = $1
   WHERE NOT t.IsDeleted ORDER BY t.TAcctName
@@ -2613,10 +2613,12 @@ LANGUAGE sql STABLE AS $$
   SELECT coalesce(max(CASE WHEN v.ViolationNumber::text ~ '^[0-9]+$' THEN v.ViolationNumber::text::integer END), 0) + 1 FROM Violations v WHERE v.GroupID = $1
 $$;
 
--- MaintenanceProblem: "EXEC GetNextWorkOrderNumberByGroupID <GroupID>" -> the next work order number (scalar).
-CREATE OR REPLACE FUNCTION GetNextWorkOrderNumberByGroupID(p_GroupID integer) RETURNS TABLE (NextNumber integer)
+-- MaintenanceProblem, frmRecurringWorkOrders: "EXEC GetNextWorkOrderNumberByGroupID <GroupID>, <Year>" -> the next work order number
+-- of the group in that year (scalar).
+CREATE OR REPLACE FUNCTION GetNextWorkOrderNumberByGroupID(p_GroupID integer, p_Year integer) RETURNS TABLE (NextNumber integer)
 LANGUAGE sql STABLE AS $$
-  SELECT coalesce(max(CASE WHEN m.WorkOrderNumber::text ~ '^[0-9]+$' THEN m.WorkOrderNumber::text::integer END), 0) + 1 FROM MaintenanceProblems m WHERE m.GroupID = $1
+  SELECT coalesce(max(CASE WHEN m.WorkOrderNumber::text ~ '^[0-9]+$' THEN m.WorkOrderNumber::text::integer END), 0) + 1 FROM MaintenanceProblems m
+  WHERE m.GroupID = $1 AND extract(year FROM coalesce(m.ProblemDate, LOCALTIMESTAMP)) = $2
 $$;
 
 -- The e-mail senders: "EXEC GetEmailSMTPHost" -> the company's SMTP host setting (scalar).
