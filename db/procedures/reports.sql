@@ -1954,6 +1954,17 @@ LANGUAGE sql STABLE AS $$
   ORDER BY r.ReportGroupID, r.DisplayIndex
 $$;
 
+-- frmMain (Run Report Group): "EXEC [LoadReportGroupReportsAllClients]" -> for every association, the reports its groups hold
+-- for it (LoadReportGroupReports), under the association's ClientID (ReportGroupMgmt selects them by group and client).
+CREATE OR REPLACE FUNCTION LoadReportGroupReportsAllClients()
+RETURNS TABLE (ReportGroupReportsID integer, ReportGroupID integer, ReportID integer, ClientID integer, DisplayIndex integer,
+  ReportTypeID integer, Alias varchar, Removed boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT x.ReportGroupReportsID, x.ReportGroupID, x.ReportID, c.ClientID, x.DisplayIndex, x.ReportTypeID, x.Alias, x.Removed
+  FROM Clients c CROSS JOIN LATERAL LoadReportGroupReports(c.ClientID) x
+  WHERE NOT c.IsDeleted ORDER BY c.ClientID, x.ReportGroupID, x.DisplayIndex
+$$;
+
 -- frmManageReportGroups: "EXEC [LoadReportParams] <ClientID>" -> the client's report options.
 CREATE OR REPLACE FUNCTION LoadReportParams(p_ClientID integer)
 RETURNS TABLE (ReportParamID integer, ClientID integer, ReportID integer, ReportGroupID integer, ParamType integer, ParamValue text,
