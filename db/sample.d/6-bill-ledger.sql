@@ -1,5 +1,8 @@
 -- Billing sample (groups billing and ledger): the billing records that made the sample book's January charges, the homes
 -- each bills, and the runs that posted them, so billing entry and preview list them with their next posting dates.
+-- Loading it again first empties the tables it fills.
+TRUNCATE BillingRecords, BillingRecordItems, BillingRuns RESTART IDENTITY;
+
 INSERT INTO BillingRecords (ClientID, Name, PostingCodeID, Description, Amount, CalcType, PostingDay, Frequency, StartDate, EndDate, ACH,
                             CostCenterID, BilledItemType, RecordNumber, AppendFrequency, AssetTypeID, TAcctID, UnitAccountID, RegularAssessment,
                             SpecialAssessment, Rounding, RentalBRType, IsDeleted) VALUES
