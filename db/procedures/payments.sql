@@ -37,7 +37,7 @@ BEGIN
              'loadlockboxverificationdatabyclient', 'loadlockboxverificationdatabyclient_priorownerswithbalanceonly', 'loadmanualreasons', 'loadnewownercoupondata', 'loadnonstandardachsettings', 'loadopenbalancesbyclienttodate',
              'loadopenchargesbyclientwithappliedinteresttodate', 'loadopenchargesbyunitaccount', 'loadopendelinquencychargesbyclientandpc', 'loadopendelinquencychargesbyclientshort', 'loadopendelinquencychargesbyunitaccount', 'loadopendepositsformultiple',
              'loadpaymentsforpositivepayoutput', 'loadpendingachbatches', 'loadpendingachpaymentbatches', 'loadpostinginfobyacctnumandlockboxcode', 'loadprimarypaymentpostingcodeforclient', 'loadrentalgrouprentpostingcodes',
-             'loadrentalgrouprentpostingcodesbyclient', 'loadshallowclients', 'loadtransaction_client', 'loadunappliedpayments', 'loadunitaccountautoapplydebits', 'loadunitaccountautoapplydebitsbyclient',
+             'loadrentalgrouprentpostingcodesbyclient', 'loadruninterestprocesses', 'loadshallowclients', 'loadtransaction_client', 'loadunappliedpayments', 'loadunitaccountautoapplydebits', 'loadunitaccountautoapplydebitsbyclient',
              'loadunitaccountautoapplydebitsbyunitaccount', 'loadunitaccountpayments', 'loadunitaccountpaymentsbyclient', 'loadunitaccountpaymentsbyclientbyartid', 'loadunitcustomfields', 'loadunittransactionaccountdetailsfromgl',
              'loadunprocessedlockboxbankbatchesbybankid', 'migratedeposititem', 'mp_getpayments', 'mp_updatepayment', 'payments_ach_batches', 'payments_coupon_rows',
              'payments_delinquency_rows', 'payments_deposit_rows', 'payments_lockbox_codes', 'payments_lockbox_rows', 'payments_open_charges', 'payments_open_debits',
@@ -2217,9 +2217,10 @@ LANGUAGE sql AS $$
   WHERE NOT COALESCE(s.IsDeleted, false) ORDER BY s.DisplayOrder, p.ProcessName, s.StageID;
 $$;
 
--- frmConfigureRunInterestProcesses / frmConfigureInterestProcess / RunInterestProcess: the run processes.
+-- frmConfigureRunInterestProcesses / frmConfigureInterestProcess / RunInterestProcess: the run processes
+-- ("ProcessName" as the grid's column test names it).
 CREATE OR REPLACE FUNCTION LoadRunInterestProcesses()
-RETURNS TABLE (RunProcessID integer, ProcessName varchar, Description varchar, LastRun timestamp)
+RETURNS TABLE (RunProcessID integer, "ProcessName" varchar, Description varchar, LastRun timestamp)
 LANGUAGE sql AS $$
   SELECT r.RunProcessID, r.ProcessName, r.Description, r.LastRun FROM InterestRunProcesses r WHERE NOT r.IsDeleted ORDER BY r.ProcessName, r.RunProcessID;
 $$;

@@ -53,7 +53,7 @@ Public Class PaymentsJobTests2
     End Sub
 
     ' Interest run processes (frmConfigureRunInterestProcesses): the form lists the run processes
-    ' not deleted, a never-run one as "[never]".
+    ' not deleted by name, a never-run one as "[never]".
     <Fact>
     Public Sub RunInterestProcesses_AreListedWithTheirLastRun()
         Exec("DELETE FROM LinkInterestProcessToInterestRunProcess; DELETE FROM InterestRunProcesses; " &
@@ -66,6 +66,8 @@ Public Class PaymentsJobTests2
                         Dim rows = CType(grid.DataSource, DataTable).Rows.Cast(Of DataRow)
                         Assert.Equal({"Monthly interest|[never]", "Quarterly interest|" & New Date(2026, 1, 1).ToShortDateString},
                                      rows.Select(Function(r) r("ProcessName") & "|" & r("Last Run")).ToArray())
+                        Dim view = CType(f.GetType().GetField("_gvMain", Any).GetValue(f), DevExpress.XtraGrid.Views.Grid.GridView)
+                        Assert.Equal({"ProcessName", "Last Run"}, view.Columns.Cast(Of DevExpress.XtraGrid.Columns.GridColumn).Where(Function(c) c.Visible).Select(Function(c) c.FieldName).ToArray())
                     End Using
                 End Sub)
     End Sub
