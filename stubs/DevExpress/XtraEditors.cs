@@ -846,6 +846,16 @@ namespace DevExpress.XtraEditors
         public FormBorderEffect FormBorderEffect { get; set; }
         /// <summary>Declared here as well: Mono's WinForms lacks the .NET 4.7 event (its DPI never changes).</summary>
         public new event EventHandler DpiChangedBeforeParent;
+        /// <summary>The thread that made the form's window. .NET answers InvokeRequired by the window's thread; Mono's
+        /// WinForms may answer false on a worker thread, and Invoke then runs the call there: Invoke marshals by it.</summary>
+        System.Threading.Thread windowThread;
+        protected override void OnHandleCreated(EventArgs e)
+        {
+            windowThread = System.Threading.Thread.CurrentThread;
+            base.OnHandleCreated(e);
+        }
+        internal bool OffWindowThread => IsHandleCreated && windowThread != null && windowThread != System.Threading.Thread.CurrentThread;
+        public new object Invoke(Delegate method, params object[] args) => OffWindowThread ? EndInvoke(BeginInvoke(method, args)) : base.Invoke(method, args);
     }
 
     /// <summary>A user control of the suite; a WinForms UserControl.</summary>
@@ -857,6 +867,8 @@ namespace DevExpress.XtraEditors
         }
         public LookAndFeel.UserLookAndFeel LookAndFeel { get; } = new LookAndFeel.UserLookAndFeel(null);
         public AppearanceObject Appearance { get; } = new AppearanceObject();
+        /// <summary>On a suite form, by the thread of the form's window, as .NET answers it (see XtraForm.Invoke).</summary>
+        public new bool InvokeRequired => FindForm() is XtraForm f && f.IsHandleCreated ? f.OffWindowThread : base.InvokeRequired;
     }
 
     /// <summary>Message boxes; shown by the WinForms MessageBox.</summary>

@@ -339,7 +339,8 @@ namespace DevExpress.XtraTreeList
         public void DeleteNode(TreeListNode node) => node?.owner?.Remove(node);
         public void ClearNodes() => Nodes.Clear();
         public TreeListNode FindNodeByID(int id) => GetNodeList().Cast<TreeListNode>().FirstOrDefault(n => n.Id == id);
-        public TreeListNode FindNodeByFieldValue(string field, object value) => GetNodeList().Cast<TreeListNode>().FirstOrDefault(n => Equals(n.GetValue(field), value));
+        public TreeListNode FindNodeByFieldValue(string field, object value) => GetNodeList().Cast<TreeListNode>().FirstOrDefault(n => Equals(n.GetValue(field)
+            ?? (n.Data != null && !(n.Data is System.Data.DataRow) ? System.ComponentModel.TypeDescriptor.GetProperties(n.Data)[field]?.GetValue(n.Data) : null), value));
         /// <summary>All nodes, parents before children.</summary>
         public IList GetNodeList()
         {
@@ -356,7 +357,8 @@ namespace DevExpress.XtraTreeList
         public void ExpandAll() => View.ExpandAll();
 
         object dataSource;
-        /// <summary>A DataTable (or DataView) names the columns (one per data column) and gives a root node per row.</summary>
+        /// <summary>A DataTable (or DataView) names the columns (one per data column) and gives a root node per row; a list of
+        /// objects gives a root node per item (its Id the item's index), the columns' values read from the item's properties.</summary>
         public object DataSource
         {
             get => dataSource;
@@ -365,6 +367,15 @@ namespace DevExpress.XtraTreeList
                 dataSource = value;
                 var table = value as System.Data.DataTable ?? (value as System.Data.DataView)?.Table;
                 Nodes.Clear();
+                if (table == null && value is IList items)
+                {
+                    nextId = 0;
+                    foreach (var item in items)
+                    {
+                        var props = System.ComponentModel.TypeDescriptor.GetProperties(item);
+                        Nodes.Add(Columns.Cast<Columns.TreeListColumn>().Select(c => props[c.FieldName]?.GetValue(item)).ToArray()).Data = item;
+                    }
+                }
                 if (table == null) return;
                 Columns.Clear();
                 foreach (System.Data.DataColumn dc in table.Columns) Columns.AddField(dc.ColumnName);
