@@ -344,3 +344,258 @@ INSERT INTO Invoices (ClientID, PayeeType, PayeeID, InvoiceNumber, InvoiceDate, 
 INSERT INTO InvoiceLineItems (InvoiceID, PostingDate, Description, Quantity, UnitPrice, Amount, ExpenseGLAccountID, CostCenterID) VALUES
   (1, '2026-01-05', 'January grounds maintenance', 1, 450, 450, 8, 1),
   (2, '2026-01-12', 'Replace hallway light fixtures', 1, 275, 275, 17, 3);
+
+-- Sample rows for the association jobs (group 'associations'), on the common sample book's
+-- associations (1 Willow Creek HOA, 2 Harbor View Rentals), homes 1-5 and accounts 1-5.
+-- Loading it again first empties the tables it fills.
+TRUNCATE MailingMatrixItems, MailingMatrixSettings, UnitBillingParameters, UnitBillingParameterDetails, GroupTypes, UnitNames,
+         ContactGroups, LinkContactToContactGroup, ApplicantStatuses, Applicants, ApplicantLinks, Vehicles, PassBadgeKeyTypes,
+         PassesBadgesKeys, MultiUnitOwners, ACHDefinitions, ACHPaymentPlans RESTART IDENTITY;
+
+-- The kinds of correspondence (mail by default; email may be chosen).
+INSERT INTO MailingMatrixItems (Correspondence, UserType, EnabledBitMask, DefaultBitMask, DisplayOrder) VALUES
+  ('Statements', 0, 3, 1, 1), ('Compliance Letters', 0, 3, 1, 2), ('Delinquency Letters', 0, 3, 1, 3), ('Newsletters', 0, 3, 2, 4),
+  ('Board Packets', 1, 3, 2, 1), ('Remittance Advice', 2, 3, 2, 1);
+INSERT INTO MailingMatrixSettings (MailingMatrixID, UserType, RefID, Mail, Email) VALUES (1, 0, 1, false, true);
+
+-- Billing parameters and the homes' ownership shares.
+INSERT INTO UnitBillingParameters (Parameter, IsPercent) VALUES ('Ownership', true), ('Square Feet', false);
+INSERT INTO UnitBillingParameterDetails (ParameterID, UnitID, ParameterValue) VALUES (1, 1, 33.333333333333), (1, 2, 33.333333333333), (1, 3, 33.333333333334),
+  (2, 1, 1850), (2, 2, 2100), (2, 3, 1640);
+
+-- Kinds of groups and names for homes.
+INSERT INTO GroupTypes (GroupType) VALUES ('Single Family'), ('Townhomes'), ('Condominiums');
+INSERT INTO UnitNames (UnitNamePlural, UnitNameSingular) VALUES ('Homes', 'Home'), ('Lots', 'Lot'), ('Lots', 'Parcel'), ('Units', 'Unit'), ('Units', 'Suite');
+
+-- The board of Willow Creek.
+INSERT INTO ContactGroups (ClientID, GroupName, ArcCommittee, IncludeInBeneficialOwnerFilings) VALUES (1, 'Board of Directors', false, true), (1, 'Architectural Committee', true, false);
+
+-- A rental application for a Harbor View unit.
+INSERT INTO ApplicantStatuses (StatusText, IsDefault) VALUES ('Pending', true), ('Approved', false), ('Declined', false);
+INSERT INTO Applicants (ClientID, GroupID, UnitID, StatusID, FirstName1, LastName1, DisplayName, Email1, CellPhone1, CurrentRent, CurrentApartmentName)
+VALUES (2, 2, 5, 1, 'Rita', 'Moreno', 'Rita Moreno', 'rita.moreno@example.com', '555-0611', 1250, 'Bayside Apartments');
+INSERT INTO ApplicantLinks (ApplicantID, ClientID, GroupID, UnitID, StatusID, CreatedBy) VALUES (1, 2, 2, 5, 1, 1);
+
+-- Vehicles, passes, badges and keys of Willow Creek accounts.
+INSERT INTO Vehicles (UnitAccountID, ContactID, NameOption, PrimaryUserName, Make, Model, Year, Color, License, State, ParkingSpace, Sticker) VALUES
+  (1, 1, 1, 'James Carter', 'Subaru', 'Outback', 2021, 'Blue', 'ABC123', 'OR', 'Driveway', 'WC-101'),
+  (2, 2, 1, 'Ana Silva', 'Toyota', 'Prius', 2019, 'Silver', 'PRS777', 'OR', 'Garage', 'WC-102');
+INSERT INTO PassBadgeKeyTypes (PBKType) VALUES ('Pool Pass'), ('Gate Key'), ('Clubhouse Badge');
+INSERT INTO PassesBadgesKeys (UnitAccountID, Type, IssuedDate, Expires, IssuedTo, SerialNumber, Note) VALUES
+  (1, 1, '2026-05-01', '2026-09-30', 'James Carter', 'P-0001', 'Summer season'),
+  (2, 2, '2025-11-12', NULL, 'Ana Silva', 'K-017', NULL);
+
+-- An owner of two Willow Creek homes.
+INSERT INTO MultiUnitOwners (ClientID, Name, Description) VALUES (1, 'Carter Family Trust', 'Holds two homes');
+DELETE FROM LinkMultiUnitOwnerToUnitAccount WHERE MUOID = 1;
+INSERT INTO LinkMultiUnitOwnerToUnitAccount (MUOID, UnitAccountID) VALUES (1, 1), (1, 3);
+
+-- An ACH draft and its monthly plan for account 2.
+INSERT INTO ACHDefinitions (UnitAccountID, Name, ContactID, AccountType, RoutingNumber, AccountNumber, BankName)
+VALUES (2, 'Ana Silva checking', 2, 0, '123000848', '000111222', 'Springfield Savings');
+INSERT INTO ACHPaymentPlans (UnitAccountID, ACHDefinitionID, Name, IsManual, ManualAmount, PaymentPlanType, TAcctID, StartDate)
+VALUES (2, 1, 'Assessments', true, 150, 0, 1, '2026-01-01');
+
+-- Corporate accounting (management-company billing) sample: billing types, the associations' billing
+-- items, a billing record and two charges (pending review, ready to post) with their history.
+TRUNCATE MCBBillingTypes, MCBBillingItems, MCBBillingRecords, MCBCharges, MCBChargeHistory RESTART IDENTITY;
+
+INSERT INTO MCBBillingTypes (BillingTypeName, BillingTypeType, CreatedBy) VALUES
+  ('Management Fee', 0, 1), ('Postage', 1, 1), ('Additional Services', 2, 1), ('Manager Time', 3, 1);
+
+INSERT INTO MCBBillingItems (Name, Description, BillingTypeID, ClientID, CalcType, FixedAmount, AmountPer, ItemCount, Floor, CostCenterID, CreatedBy) VALUES
+  ('Monthly management fee', 'Flat monthly fee', 1, 1, 0, 1250, 0, 0, 0, 1, 1),
+  ('Statement postage', 'Per mailed statement', 2, 1, 1, 0, 0.65, 3, 0, 1, 1),
+  ('Monthly management fee', 'Flat monthly fee', 1, 2, 0, 900, 0, 0, 0, 0, 1);
+
+INSERT INTO MCBBillingRecords (Name, PostingCodeID, TAcctID, Description, BillingTypeID, PostingDay, Frequency, CostCenterID, CreatedBy) VALUES
+  ('Management fees', 0, 0, 'Monthly billing of management fees', 1, 1, 0, 0, 1);
+
+INSERT INTO MCBCharges (ClientId, BillingItemID, Status, Details, Amount, AmountPer, Quantity, Floor, ChargedBy, CreatedBy) VALUES
+  (1, 2, 0, 'Annual meeting mailing', 0, 0.65, 120, 0, 1, 1),
+  (2, 3, 1, 'December management fee', 900, 0, 0, 0, 1, 1);
+
+INSERT INTO MCBChargeHistory (ChargeId, ClientId, BillingItemID, Status, Details, Amount, AmountPer, Quantity, Floor, ChargedBy, UserID)
+SELECT c.ChargeId, c.ClientId, c.BillingItemID, c.Status, c.Details, c.Amount, c.AmountPer, c.Quantity, c.Floor, c.ChargedBy, c.CreatedBy FROM MCBCharges c;
+
+-- Sample rows of the payables jobs beyond the common sample book: account terms, recurring-invoice
+-- categories, insurance types, each association's invoice workflow and a vendor's policy. The
+-- tables the payables jobs fill are emptied first, so a reload starts clean.
+TRUNCATE APApprovals, LinkGLTransactionToInvoice, RecurringInvoiceCategories, InsuranceTypes, CDReports, PaymentWorkflowDefinitions,
+         OtherPayees, ApprovalOverrides, AcctTerms, VendorInsurance, Payments, LinkInvoiceToPayment, AppliedPaymentsAP, Recurrence,
+         InvoiceRecurrence, VendorCreditMemos, VendorCreditApplications, VendorContacts, Vendor1099, VendorActivityTypes,
+         LinkVendorToActivityType, APLog, CDSettings, CDPaymentLinks, PaymentImages, NoteCategories, BankAccountRequests, APProcesses,
+         APClientLinks, ProcessStages, AdvancedSetups, APAdditionalOptions, InvoiceActions RESTART IDENTITY;
+
+INSERT INTO AcctTerms (AcctTerm, Days, IsDefault) VALUES ('Due on receipt', 0, false), ('Net 15', 15, false), ('Net 30', 30, true);
+INSERT INTO RecurringInvoiceCategories (Category) VALUES ('Utilities'), ('Landscaping'), ('Insurance');
+INSERT INTO InsuranceTypes (InsuranceType) VALUES ('General Liability'), ('Workers Compensation'), ('Auto');
+INSERT INTO PaymentWorkflowDefinitions (ClientID, Received, Validated, APApproved, MgrApproved, ReadyToPay, PostedToGL, APApprovedNum, MgrApprovedNum, BoardApprovedNum)
+VALUES (1, true, true, true, true, true, true, 1, 1, 1), (2, true, false, true, false, true, true, 1, 1, 1);
+INSERT INTO VendorInsurance (VendorID, InsuranceCompany, PolicyNumber, ExpirationDate, HoldPaymentsOnExpiration, Type)
+VALUES (1, 'Cascade Mutual', 'GL-55012', '2027-06-30', true, 1);
+
+-- Sample rows the payments jobs need beyond the common sample book (db/sample-data.sql): the
+-- association's payment posting code takes lockbox payments under a lockbox code, and the bank
+-- knows the management company's customer number there. Loading again sets the same values.
+UPDATE PostingCodes SET LockBoxFlag = true, LockboxCode = '0412' WHERE ClientID = 1 AND PostingCode = 'PMT';
+UPDATE Banks SET MgmtCoID = 'LPM-7781' WHERE Name = 'First Community Bank';
+
+-- Sample rows for the shell group's jobs (the portfolio tree, search, users and settings): the
+-- division's type, Willow Creek HOA placed under the company's division in the tree (Harbor View
+-- Rentals stays at the top), a program version for the versions list, phone types, the API's
+-- areas and methods, and two fact sheet items of the client dashboard.
+TRUNCATE DivisionTypes, Versions, PhoneTypes, APIAreas, APIMethods, APIUsers, LinkAPIUserToAPIArea, LinkAPIUserToClient, LinkAPIUserToAPIMethod, FactSheetItems, FactSheetItemUserPreferences, UserAssignments RESTART IDENTITY;
+INSERT INTO DivisionTypes (DivisionType) VALUES ('Office');
+UPDATE Divisions SET DivisionType = 1 WHERE DivisionID = 1;
+UPDATE Clients SET ParentType = 0, ParentID = 1 WHERE ClientID = 1;
+INSERT INTO Versions (VersionNumber, VersionDate) VALUES ('1.0.0', '2026-01-05');
+INSERT INTO PhoneTypes (PhoneType) VALUES ('Home'), ('Mobile'), ('Work');
+INSERT INTO APIAreas (ParentID, AreaName) VALUES (0, 'Accounts'), (0, 'Associations'), (1, 'Balances');
+INSERT INTO APIMethods (APIMethod, Description, Type) VALUES ('GetBalance', 'Balance of a homeowner account', 0), ('GetClients', 'The associations', 0);
+INSERT INTO FactSheetItems (Field, DashboardLevel, DisplayOrder, SourceTable, SourceColumn, SourceIDColumn) VALUES
+  ('Client Code', 3, 1, 'Clients', 'ClientCode', 'ClientID'), ('Legal Name', 3, 2, 'Clients', 'LegalName', 'ClientID');
+
+-- Billing sample (groups billing and ledger): the billing records that made the sample book's January charges, the homes
+-- each bills, and the runs that posted them, so billing entry and preview list them with their next posting dates.
+-- Loading it again first empties the tables it fills.
+TRUNCATE BillingRecords, BillingRecordItems, BillingRuns RESTART IDENTITY;
+
+INSERT INTO BillingRecords (ClientID, Name, PostingCodeID, Description, Amount, CalcType, PostingDay, Frequency, StartDate, EndDate, ACH,
+                            CostCenterID, BilledItemType, RecordNumber, AppendFrequency, AssetTypeID, TAcctID, UnitAccountID, RegularAssessment,
+                            SpecialAssessment, Rounding, RentalBRType, IsDeleted) VALUES
+  (1, 'Quarterly Assessment', 1, 'Regular quarterly assessment', 150, 0, 1, 1, '2026-01-01', '2030-12-31', false, 1, 0, 0, false, 0, 1, 0, true, false, 0, 0, false),
+  (2, 'Monthly Owner Dues', 4, 'Monthly dues of the rental owners', 200, 0, 1, 0, '2026-01-01', '2030-12-31', false, 3, 0, 0, false, 0, 3, 0, false, false, 0, 0, false);
+
+INSERT INTO BillingRecordItems (BillingRecordID, UnitID, Processed)
+SELECT b.BillingRecordID, u.UnitID, true FROM BillingRecords b JOIN Units u ON u.ClientID = b.ClientID AND NOT u.IsDeleted
+WHERE b.Name IN ('Quarterly Assessment', 'Monthly Owner Dues');
+
+INSERT INTO BillingRuns (BillingRecordID, ClientID, BatchID, RunDate, PostingDate, CreatedBy)
+SELECT b.BillingRecordID, b.ClientID, 0, '2026-01-01', '2026-01-01', 1 FROM BillingRecords b WHERE b.Name IN ('Quarterly Assessment', 'Monthly Owner Dues');
+
+-- Sample rows the financial reports need beyond the common sample book (db/sample-data.sql): the
+-- approved 2026 operating budget of Willow Creek HOA (monthly amounts by fiscal month 0-11), and a
+-- paid bill of Harbor View Rentals (posted to the ledger, then paid by check 2001 from its operating
+-- account). Loading again leaves one of each.
+INSERT INTO Budgets (Year, ClientID, Name, Note, Approved, Locked)
+SELECT 2026, 1, '2026 Operating Budget', 'Adopted at the annual meeting', true, true
+WHERE NOT EXISTS (SELECT 1 FROM Budgets WHERE ClientID = 1 AND Year = 2026 AND Name = '2026 Operating Budget');
+DELETE FROM BudgetItems WHERE BudgetID = (SELECT BudgetID FROM Budgets WHERE ClientID = 1 AND Year = 2026 AND Name = '2026 Operating Budget');
+DELETE FROM BudgetLines WHERE BudgetID = (SELECT BudgetID FROM Budgets WHERE ClientID = 1 AND Year = 2026 AND Name = '2026 Operating Budget');
+INSERT INTO BudgetLines (BudgetID, AccountID, CostCenterID, Note)
+SELECT b.BudgetID, l.AccountID, 1, l.Note FROM Budgets b,
+  (VALUES (6, 'Quarterly assessments'), (8, 'Grounds maintenance contract')) l (AccountID, Note)
+WHERE b.ClientID = 1 AND b.Year = 2026 AND b.Name = '2026 Operating Budget';
+INSERT INTO BudgetItems (BudgetID, BudgetLineID, AccountID, Month, Amount)
+SELECT l.BudgetID, l.BudgetLineID, l.AccountID, m, CASE l.AccountID WHEN 6 THEN 150 ELSE 450 END
+FROM BudgetLines l JOIN Budgets b ON b.BudgetID = l.BudgetID, generate_series(0, 11) m
+WHERE b.ClientID = 1 AND b.Year = 2026 AND b.Name = '2026 Operating Budget';
+
+INSERT INTO Invoices (ClientID, PayeeType, PayeeID, InvoiceNumber, InvoiceDate, DueDate, PostingDate, Amount, APGLAccountID, Received, ReceivedDate,
+                      APApproved, APPosted, GLTransactionID, PaymentGLAccountID, PaymentCCID, PaymentAmount, PaymentCheckNumber, PaymentDate, CreatedBy)
+SELECT 2, 14, 2, 'BSE-1990', '2025-12-10', '2026-01-09', '2025-12-10', 180, 13, true, '2025-12-11', true, true, 1011, 10, 3, 180, '2001', '2026-01-05', 1
+WHERE NOT EXISTS (SELECT 1 FROM Invoices WHERE InvoiceNumber = 'BSE-1990');
+INSERT INTO InvoiceLineItems (InvoiceID, PostingDate, Description, Quantity, UnitPrice, Amount, ExpenseGLAccountID, CostCenterID, AmountApplied)
+SELECT InvoiceID, '2025-12-10', 'Repair lobby door closer', 1, 180, 180, 17, 3, 180 FROM Invoices i WHERE InvoiceNumber = 'BSE-1990'
+  AND NOT EXISTS (SELECT 1 FROM InvoiceLineItems l WHERE l.InvoiceID = i.InvoiceID);
+DELETE FROM AppliedPaymentsAP WHERE PaymentID IN (SELECT PaymentID FROM Payments WHERE ClientID = 2 AND CheckNumber = '2001');
+DELETE FROM LinkInvoiceToPayment WHERE PaymentID IN (SELECT PaymentID FROM Payments WHERE ClientID = 2 AND CheckNumber = '2001');
+DELETE FROM Payments WHERE ClientID = 2 AND CheckNumber = '2001';
+INSERT INTO Payments (ClientID, PaymentGLAccountID, PaymentCCID, PayeeName, PayeeType, PayeeID, PaymentType, CheckNumber, CheckNumberSeries, Amount,
+                      PaymentDate, Memo, PayeeAddress, Printed, GLTransactionID, Voided, CreatedBy)
+VALUES (2, 10, 3, 'Bright Spark Electric', 14, 2, 0, '2001', 0, 180, '2026-01-05', 'BSE-1990', '9 Volt Ave, Springfield, OR 97477', true, 1012, false, 1);
+INSERT INTO LinkInvoiceToPayment (InvoiceID, PaymentID)
+SELECT i.InvoiceID, p.PaymentID FROM Invoices i, Payments p WHERE i.InvoiceNumber = 'BSE-1990' AND p.ClientID = 2 AND p.CheckNumber = '2001';
+INSERT INTO AppliedPaymentsAP (PaymentID, InvoiceID, LineItemID, PaymentGLAccount, CostCenterID, Amount, GLTransactionID, CreatedBy)
+SELECT p.PaymentID, i.InvoiceID, li.LineItemID, 10, 3, 180, 1012, 1
+FROM Payments p, Invoices i JOIN InvoiceLineItems li ON li.InvoiceID = i.InvoiceID
+WHERE i.InvoiceNumber = 'BSE-1990' AND p.ClientID = 2 AND p.CheckNumber = '2001';
+-- Source 1: the bill (expense against payables), Source 2: its check (payables against the bank).
+DELETE FROM GeneralLedger WHERE ClientID = 2 AND TransactionID IN (1011, 1012);
+INSERT INTO GeneralLedger (ClientID, TransactionID, AccountID, PostingDate, Source, Debit, Amount, CostCenterID, Description, CreatedBy) VALUES
+  (2, 1011, 17, '2025-12-10', 1, true, 180, 3, 'Bright Spark Electric BSE-1990', 1),
+  (2, 1011, 13, '2025-12-10', 1, false, 180, 3, 'Bright Spark Electric BSE-1990', 1),
+  (2, 1012, 13, '2026-01-05', 2, true, 180, 3, 'Check 2001 Bright Spark Electric', 1),
+  (2, 1012, 10, '2026-01-05', 2, false, 180, 3, 'Check 2001 Bright Spark Electric', 1);
+
+-- The sample book's report group (089 frmManageReportGroups, frmRunReportGroup): a master group with the balance sheet
+-- and the AP aging report (built-in reports are placed as -ReportID), as ReportGroup.Save writes it. The tables the report
+-- runner's jobs fill are emptied first, so a reload starts clean.
+TRUNCATE UserReportDefinitions, UserReportDefinitionColumns, URDColumnSettings, URDProperties, ReportGroups, ReportGroupOverrides,
+         ReportGroup_Reports, ReportParams, Client_Reports RESTART IDENTITY;
+INSERT INTO ReportGroups (ReportGroupName, CoverSheetID, IsDeleted, UserID) VALUES ('Monthly Board Package', -1, false, 1);
+INSERT INTO ReportGroup_Reports (ReportGroupID, ReportID, ClientID, DisplayIndex, Removed, IsDeleted, UserID, Alias)
+SELECT g.ReportGroupID, x.ReportID, 0, x.DisplayIndex, false, false, 1, ''
+FROM ReportGroups g, (VALUES (-2, 0), (-7, 1)) x(ReportID, DisplayIndex) WHERE g.ReportGroupName = 'Monthly Board Package';
+
+-- Sample rows of the printing jobs of the group 'reports': the third-party printing providers (in the order
+-- of the PrintingProviders values, their PrinterIDs), the job types (Assignment.PrintJobTypes) and the options
+-- each provider offers. The tables the printing jobs fill are emptied first, so a reload starts clean.
+TRUNCATE ThirdPartyPrinters, ThirdPartyPrinterJobTypes, ThirdPartyPrinterOptions, ThirdPartyPrinterAssignments,
+         ThirdPartyPrinterAssignedOptions, ThirdPartyPrinterAccountInfo, ThirdPartyPrintOrders, PrintErrorLog RESTART IDENTITY;
+
+INSERT INTO ThirdPartyPrinters (Name, PossibleStatuses) VALUES
+  ('LetterStream', 'Received;Printed;Mailed;'), ('Optimal Outsource', 'Received;Mailed;'),
+  ('Page-per-Page', 'Received;Printed;Mailed;'), ('SouthData', 'Received;Mailed;'),
+  ('HOAMailers', 'Received;Mailed;'), ('Bank-A-Count', 'Received;Mailed;');
+
+INSERT INTO ThirdPartyPrinterJobTypes (JobType) VALUES
+  ('Compliance'), ('Maintenance'), ('Miscellaneous'), ('Statements'), ('Coupons'), ('Delinquency'),
+  ('Client Coupon'), ('Automated Statement Mailing'), ('Collection Letter');
+
+INSERT INTO ThirdPartyPrinterOptions (PrinterID, Name, PossibleValues, DefaultValue, DisplayOrder) VALUES
+  (1, 'mail type', 'first class, certified', 'first class', 1), (1, 'paper', 'white, recycled', 'white', 2),
+  (1, 'cover sheet', 'True, False', 'False', 3), (1, 'duplex', 'True, False', 'False', 4),
+  (1, 'colored ink', 'True, False', 'False', 5), (1, 'return envelope', 'True, False', 'False', 6),
+  (1, 'affidavit', 'True, False', 'False', 7),
+  (2, 'mail type', 'first class, certified', 'first class', 1), (2, 'color printing', 'True, False', 'False', 2),
+  (3, 'postage', 'first class, certified', 'first class', 1), (3, 'paper color', 'white, ivory', 'white', 2),
+  (3, 'colored ink', 'True, False', 'False', 3), (3, 'double-sided', 'True, False', 'False', 4),
+  (3, 'rush order', 'True, False', 'False', 5), (3, 'instructions', '', '', 6),
+  (4, 'postage', 'first class, certified', 'first class', 1), (4, 'paper color', 'white, ivory', 'white', 2),
+  (4, 'colored ink', 'True, False', 'False', 3), (4, 'double-sided', 'True, False', 'False', 4),
+  (5, 'certified-hm', 'True, False', 'False', 1), (5, 'duplex-hm', 'True, False', 'False', 2),
+  (5, 'color-hm', 'True, False', 'False', 3), (5, 'include return envelopes-hm', 'True, False', 'False', 4);
+
+-- Field codes of report cover sheets (the print engine merges each from the column of its name).
+DELETE FROM FieldCodes WHERE ReportCoverSheet;
+INSERT INTO FieldCodes (FieldCodeType, Code, Label, Description, Editable, ReportCoverSheet, DemoData) VALUES
+  (0, '[ClientName]', 'Association name', 'The association''s name', false, true, 'Willow Creek HOA'),
+  (0, '[ClientLegalName]', 'Association legal name', 'The association''s legal name', false, true, 'Willow Creek Homeowners Association'),
+  (0, '[ManagerName]', 'Manager', 'The association''s manager', false, true, 'Maria Lopez'),
+  (0, '[MgmtCoName]', 'Management company', 'The management company''s name', false, true, 'Lakeside Property Management'),
+  (0, '[ReportStartDate]', 'Report start date', 'The first day the reports cover', false, true, '01/01/2026'),
+  (0, '[ReportEndDate]', 'Report end date', 'The last day the reports cover', false, true, '01/31/2026');
+
+-- Sample rows for the shell group's later jobs: the field codes the template editors list and the
+-- demo data form edits, each with its demo value. Loading again sets the same rows.
+DELETE FROM FieldCodes WHERE Code IN ('[OwnerName]', '[UnitAddress]', '[AccountNumber]', '[ViolationDate]');
+INSERT INTO FieldCodes (FieldCodeType, Code, Label, Description, DemoData, Violation, WorkOrder, Statement, Delinquency, Architectural, Miscellaneous) VALUES
+  (0, '[OwnerName]', 'Owner Name', 'The primary owner''s name', 'James Carter', true, true, true, true, true, true),
+  (0, '[UnitAddress]', 'Unit Address', 'The home''s street address', '12 Willow Ln', true, true, true, true, true, true),
+  (0, '[AccountNumber]', 'Account Number', 'The homeowner account number', 'WCH-0001', false, false, true, true, false, true),
+  (0, '[ViolationDate]', 'Violation Date', 'The date the violation was observed', '01/15/2026', true, false, false, false, false, false);
+
+-- The columns a custom file format (bank validation, coupon, statement files) may hold.
+TRUNCATE CustomFileColumns, CustomFileColumnSettings RESTART IDENTITY;
+INSERT INTO CustomFileColumns (ColumnName, Description, DataColumnName, IsDefault) VALUES
+  ('Account', 'Owner account number', 'AccountNumber', true),
+  ('Owner', 'Primary owner name', 'DisplayName', true),
+  ('Address', 'Home address', 'Address1', false),
+  ('Balance', 'Account balance', 'Balance', false);
+
+-- Sample rows for the work-queues jobs: the knowledge base the violation and work order forms pick from (a violation
+-- category with two items, a maintenance category with one), as the knowledge-base forms save them.
+INSERT INTO KBCategories (KBCatID, CategoryName, KBCatType, CreatedBy, IsDeleted) VALUES
+  (1, 'Landscaping', 0, 1, false), (2, 'Plumbing', 1, 1, false)
+ON CONFLICT (KBCatID) DO NOTHING;
+INSERT INTO KBItems (KBItemID, KBCatID, ItemName, KBItemType, RequiredAction, Score, QuickPicker, ViolationType, Inactive, IsDeleted) VALUES
+  (1, 1, 'Lawn not mowed', 0, 'Mow the lawn within 10 days.', 1, true, 0, false, false),
+  (2, 1, 'Dead tree', 0, 'Remove the dead tree within 30 days.', 2, false, 0, false, false),
+  (3, 2, 'Leaking pipe', 1, 'Repair the leak.', 1, false, 0, false, false)
+ON CONFLICT (KBItemID) DO NOTHING;
+DO $$ BEGIN
+  PERFORM setval(pg_get_serial_sequence('kbcategories', 'kbcatid'), greatest((SELECT max(KBCatID) FROM KBCategories), 1));
+  PERFORM setval(pg_get_serial_sequence('kbitems', 'kbitemid'), greatest((SELECT max(KBItemID) FROM KBItems), 1));
+END $$;

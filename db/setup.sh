@@ -12,8 +12,8 @@ line="$(bash "$here/../stubs/OleDb/start-db.sh")"
 psql_args=(-h 127.0.0.1 -p "${CALIBER_PGPORT:-55432}" -U postgres -d "${CALIBER_PGDB:-caliber}" -q -v ON_ERROR_STOP=1)
 bin="$(ls -d /usr/lib/postgresql/*/bin | sort -V | tail -n 1)"
 shopt -s nullglob
-files=("$here/schema.sql" "$here"/schema.d/*.sql "$here"/procedures/*.sql)
-[ "${1:-}" = sample ] && files+=("$here/sample-data.sql" "$here"/sample.d/*.sql)
+files=("$here/schema.sql" "$here"/procedures/*.sql)
+[ "${1:-}" = sample ] && files+=("$here/sample-data.sql")
 for f in "${files[@]}"; do
   # psql runs as the caller (or as postgres for root): the files are handed over on stdin.
   if [ "$(id -u)" = 0 ]; then runuser -u postgres -- "$bin/psql" "${psql_args[@]}" <"$f" >&2
