@@ -60,7 +60,9 @@ Public Class CCRImportTests
     <Fact>
     Public Sub ImportingAWorkbook_SavesTheRowsWithCodeAndText_AndLinksTheirViolationItems()
         Dim er As String = ""
-        Assert.True(mDB.Data.ExecuteSQL("DELETE FROM CCRAssignments; DELETE FROM KBItems; DELETE FROM KBCategories; DELETE FROM CCRs", er), er)
+        ' The workbook's categories start anew; the sample book's knowledge base stays for the other jobs' tests.
+        Assert.True(mDB.Data.ExecuteSQL("DELETE FROM CCRAssignments; DELETE FROM CCRs; DELETE FROM KBItems WHERE KBCatID IN (SELECT KBCatID FROM KBCategories WHERE CategoryName IN ('Parking', 'Waste')); " &
+                                        "DELETE FROM KBCategories WHERE CategoryName IN ('Parking', 'Waste')", er), er)
         Dim file As String = WriteWorkbook({
             {"Code", "Text", "Page", "Comment", "Category", "Item", "Action"},
             {"A-1", "No trailers in driveways", "4", "", "Parking", "Trailer", "Remove within 7 days"},
