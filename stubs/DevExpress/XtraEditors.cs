@@ -854,7 +854,7 @@ namespace DevExpress.XtraEditors
             windowThread = System.Threading.Thread.CurrentThread;
             base.OnHandleCreated(e);
         }
-        internal bool OffWindowThread => IsHandleCreated && windowThread != null && windowThread != System.Threading.Thread.CurrentThread;
+        internal bool OffWindowThread => IsHandleCreated && windowThread != null && windowThread.IsAlive && windowThread != System.Threading.Thread.CurrentThread;
         public new object Invoke(Delegate method, params object[] args) => OffWindowThread ? EndInvoke(BeginInvoke(method, args)) : base.Invoke(method, args);
     }
 

@@ -11,6 +11,9 @@ Public Module Sta
         Dim failure As Exception = Nothing
         Dim t As New Threading.Thread(Sub()
                                           Try
+                                              ' The UI thread's context, as the program's message loop (My.Application) sets it: a
+                                              ' BackgroundWorker started here then reports back on this thread.
+                                              Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
                                               body()
                                           Catch ex As Exception
                                               failure = ex

@@ -2,12 +2,15 @@ Imports AlmeVo.Enums
 Imports Xunit
 
 ' The local database the direct connection reaches (stubs/OleDb): started, with the data host's
-' tables and the sample data, by db/setup.sh unless CALIBER_PGSQL already names one.
+' tables and the sample data, by db/setup.sh unless CALIBER_PGSQL already names one. Each test class
+' that uses it starts from the sample book: a database of its own making is loaded anew for each.
 Public Class LocalDatabase
     Public ReadOnly Data As CaliberData.Data
+    Private Shared ownDatabase As Boolean
 
     Public Sub New()
-        If String.IsNullOrEmpty(Environment.GetEnvironmentVariable("CALIBER_PGSQL")) Then
+        If ownDatabase OrElse String.IsNullOrEmpty(Environment.GetEnvironmentVariable("CALIBER_PGSQL")) Then
+            ownDatabase = True
             Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
             Do Until IO.File.Exists(IO.Path.Combine(dir, "db/setup.sh"))
                 dir = IO.Path.GetDirectoryName(dir.TrimEnd("/"c))
