@@ -191,23 +191,6 @@ $$;
 -- ---------------------------------------------------------------------------------------------
 -- Printing (074): letters' e-mail parameters, the coupon's bank, amounts due, address labels.
 
--- The e-mail details of a letter: the recipient (RecipientType 10 an employee, 14 a vendor, any other a
--- contact), the association and its manager.
-CREATE OR REPLACE FUNCTION rprt_letter_email_parameters(RecipientType integer, RecipientID integer, ClientID integer, GroupID integer)
-RETURNS TABLE (RecipientEmail varchar, RecipientName varchar, ClientName varchar, ManagerName varchar, ManagerEmail varchar)
-LANGUAGE sql STABLE AS $$
-  SELECT r.Email::varchar, r.Name::varchar, c.ClientName::varchar,
-    NULLIF(trim(COALESCE(m.FirstName, '') || ' ' || COALESCE(m.LastName, '')), '')::varchar, m.Email::varchar
-  FROM (SELECT e.Email, trim(COALESCE(e.FirstName, '') || ' ' || COALESCE(e.LastName, '')) AS Name FROM Employees e WHERE $1 = 10 AND e.EmployeeID = $2
-        UNION ALL SELECT v.Email, COALESCE(v.CompanyName, v.VendorName) FROM Vendors v WHERE $1 = 14 AND v.VendorID = $2
-        UNION ALL SELECT COALESCE(NULLIF(k.Email1, ''), NULLIF(k.Email, ''),
-                                 (SELECT x.Email FROM Emails x WHERE x.RefType = 24 AND x.RefID = k.ContactID AND NOT x.IsDeleted ORDER BY x.IsPrimary DESC NULLS LAST, x.EmailID LIMIT 1)),
-                        COALESCE(NULLIF(k.DisplayName, ''), trim(COALESCE(k.FirstName1, k.FirstName, '') || ' ' || COALESCE(k.LastName1, k.LastName, '')))
-                 FROM Contacts k WHERE $1 NOT IN (10, 14) AND k.ContactID = $2) r
-  LEFT JOIN Clients c ON c.ClientID = $3
-  LEFT JOIN Employees m ON m.EmployeeID = c.ManagerID
-$$;
-
 -- PrintEngine: "EXEC GetTotalAmountDue <UnitAccountID>" -> the account's balance (scalar).
 CREATE OR REPLACE FUNCTION GetTotalAmountDue(UnitAccountID integer)
 RETURNS TABLE (TotalAmountDue numeric) LANGUAGE sql STABLE AS $$ SELECT ua_balance($1) $$;

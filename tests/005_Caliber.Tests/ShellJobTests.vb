@@ -61,15 +61,14 @@ Public Class ShellJobTests
     Public Sub PortfolioTree_LoadsDivisionsAssociationsGroupsAndHomes()
         Sta.Run(Sub()
                     Caliber.Globals.fMain = New Caliber.frmMain()
-                    Using tv As New Caliber.frmDXMainTreeView(), host As New Form()
+                    ' The home dashboard loads on a worker behind a "Loading Dashboard." dialog that the worker's completion
+                    ' closes; under Mono the completion can come before the dialog stands, so a timer closes one left open (each reload of the tree loads it again).
+                    Using tv As New Caliber.frmDXMainTreeView(), host As New Form(), closer As New Timer With {.Interval = 1000, .Enabled = True}
+                        AddHandler closer.Tick, Sub() Array.ForEach(Application.OpenForms.OfType(Of Common_Objects.frmStatus)().Where(Function(d) d.Visible).ToArray(), Sub(d) d.Close())
                         tv.uAdmin = New Caliber.ucAdmin()
                         host.Controls.Add(tv.uAdmin)
                         host.Show()
                         GetType(Caliber.frmMain).GetProperty("mAdmin", Any).SetValue(Caliber.Globals.fMain, tv.uAdmin)
-                        ' The home dashboard loads on a worker behind a "Loading Dashboard." dialog that the worker's completion
-                        ' closes; under Mono the completion can come before the dialog stands, so a timer closes one left open (each reload of the tree loads it again).
-                        Dim closer As New Timer With {.Interval = 1000, .Enabled = True}
-                        AddHandler closer.Tick, Sub() Array.ForEach(Application.OpenForms.OfType(Of Common_Objects.frmStatus)().Where(Function(d) d.Visible).ToArray(), Sub(d) d.Close())
                         tv.LoadControl()
                         Dim tree = Field(Of DevExpress.XtraTreeList.TreeList)(tv, "tvMain")
                         Dim toggle = Field(Of DevExpress.XtraBars.BarButtonItem)(tv, "tsbShowHideInactiveClients")
@@ -81,7 +80,6 @@ Public Class ShellJobTests
                         Dim g As Common_Objects.Group = CType(tree.Nodes(0).Nodes(0).Nodes(0).Nodes(0).Tag, Common_Objects.Group)
                         Assert.True(Caliber.Globals.gCore.Units.LoadStubs(g))
                         Assert.Equal({"12 Willow Ln", "14 Willow Ln", "16 Willow Ln"}, g.AllUnits.Cast(Of Common_Objects.Unit).Select(Function(u) u.Address1).ToArray())
-                        closer.Dispose()
                     End Using
                 End Sub)
     End Sub
