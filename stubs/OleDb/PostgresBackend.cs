@@ -208,6 +208,7 @@ namespace System.Data.OleDb
         private static NpgsqlParameter ToNpgsql(string name, OleDbParameter p)
         {
             var value = p.BoundValue();
+            if (value is DataTable table) return TableInput(name, table);
             var t = PgType(p.OleDbType);
             if (!(value is DBNull))
             {
@@ -220,6 +221,53 @@ namespace System.Data.OleDb
             var np = new NpgsqlParameter { ParameterName = name, Value = value };
             if (t.HasValue) np.NpgsqlDbType = t.Value;
             return np;
+        }
+
+        /// <summary>A table input (SQL Server's table-valued parameter, SqlDbType.Structured): a table
+        /// of one column goes as an array of its values (an integer[] of IDs, a text[] ...); a table
+        /// of several columns as jsonb, an array of one object per row whose keys are the column
+        /// names in lower case (so that json_to_recordset(p) AS x(invoiceid integer, ...) reads it).</summary>
+        private static NpgsqlParameter TableInput(string name, DataTable table)
+        {
+            if (table.Columns.Count == 1)
+            {
+                var type = table.Columns[0].DataType;
+                var values = Array.CreateInstance(type, table.Rows.Count);
+                for (int i = 0; i < values.Length; i++)
+                    if (!(table.Rows[i][0] is DBNull)) values.SetValue(table.Rows[i][0], i);
+                return new NpgsqlParameter { ParameterName = name, Value = values };
+            }
+            var sb = new StringBuilder("[");
+            foreach (DataRow row in table.Rows)
+            {
+                sb.Append(sb.Length > 1 ? ",{" : "{");
+                for (int i = 0; i < table.Columns.Count; i++)
+                {
+                    if (i > 0) sb.Append(',');
+                    JsonString(sb, table.Columns[i].ColumnName.ToLowerInvariant());
+                    sb.Append(':');
+                    var v = row[i];
+                    if (v is DBNull) sb.Append("null");
+                    else if (v is bool b) sb.Append(b ? "true" : "false");
+                    else if (v is DateTime d) JsonString(sb, d.ToString("yyyy-MM-ddTHH:mm:ss.FFFFFFF", Globalization.CultureInfo.InvariantCulture));
+                    else if (v is IConvertible && !(v is string) && !(v is char) && !(v is Enum)) sb.Append(Convert.ToString(v, Globalization.CultureInfo.InvariantCulture));
+                    else JsonString(sb, Convert.ToString(v, Globalization.CultureInfo.InvariantCulture));
+                }
+                sb.Append('}');
+            }
+            return new NpgsqlParameter { ParameterName = name, Value = sb.Append(']').ToString(), NpgsqlDbType = NpgsqlDbType.Jsonb };
+        }
+
+        private static void JsonString(StringBuilder sb, string s)
+        {
+            sb.Append('"');
+            foreach (var ch in s)
+            {
+                if (ch == '"' || ch == '\\') sb.Append('\\').Append(ch);
+                else if (ch < ' ') sb.Append("\\u").Append(((int)ch).ToString("x4"));
+                else sb.Append(ch);
+            }
+            sb.Append('"');
         }
 
         private static NpgsqlDbType? PgType(OleDbType t)

@@ -1,7 +1,7 @@
 // Build tool for the OleDb stand-in: RefStrip <System.Data.dll> <output.dll>
-// Writes a copy of a reference System.Data.dll without the types of namespace System.Data.OleDb
-// (and without any member whose signature names one of them), so that a project compiled against
-// the copy and the stand-in (OleDb.Stub.dll) binds System.Data.OleDb.* to the stand-in.
+// Writes a copy of a reference System.Data.dll without the types of the namespaces System.Data.OleDb
+// and System.Data.SqlClient (and without any member whose signature names one of them), so that a
+// project compiled against the copy and the stand-in (OleDb.Stub.dll) binds both to the stand-in.
 using System;
 using System.IO;
 using System.Linq;
@@ -9,13 +9,13 @@ using Mono.Cecil;
 
 static class Program
 {
-    const string Ns = "System.Data.OleDb";
+    static readonly string[] Ns = { "System.Data.OleDb", "System.Data.SqlClient" };
 
     static int Main(string[] args)
     {
         if (args.Length != 2) { Console.Error.WriteLine("usage: RefStrip <System.Data.dll> <output.dll>"); return 2; }
         var module = ModuleDefinition.ReadModule(args[0]);
-        foreach (var t in module.Types.Where(t => t.Namespace == Ns).ToList()) module.Types.Remove(t);
+        foreach (var t in module.Types.Where(t => Ns.Contains(t.Namespace)).ToList()) module.Types.Remove(t);
         foreach (var t in module.GetTypes().ToList())
         {
             foreach (var m in t.Methods.Where(m => Names(m.ReturnType) || m.Parameters.Any(p => Names(p.ParameterType))).ToList()) t.Methods.Remove(m);
@@ -47,6 +47,6 @@ static class Program
             if (s is GenericInstanceType g && g.GenericArguments.Any(Names)) return true;
             t = s.ElementType;
         }
-        return t != null && (t.DeclaringType != null ? Names(t.DeclaringType) : t.Namespace == Ns);
+        return t != null && (t.DeclaringType != null ? Names(t.DeclaringType) : Ns.Contains(t.Namespace));
     }
 }
