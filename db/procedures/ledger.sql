@@ -1378,3 +1378,48 @@ LANGUAGE sql AS $$
   WHERE NOT l.IsDeleted AND i.InvoiceDate >= date_trunc('day', p_StartDate) AND i.InvoiceDate < date_trunc('day', p_EndDate) + interval '1 day'
   GROUP BY c.ClientID, c.ClientName ORDER BY c.ClientName;
 $$;
+
+-- ARTransaction.GetReverseEntryARTBatch, from the batch viewer's AR reversal (table input
+-- @ARTransactionIDs, handed over as an array of its IDs; @InputPostingDate, @UserID) -> "Result": per
+-- ID, an error where the entry isn't there, whether it is already reversed, and its original debit and
+-- credit accounts (for a rental parent's reversal). For each entry not yet reversed, the payments applied
+-- to or from it and its interest links are taken back, as the single reversal (GetReverseEntryART) does.
+CREATE OR REPLACE FUNCTION GetReverseEntryARTBatch(ARTransactionIDs integer[], InputPostingDate timestamp, UserID integer)
+RETURNS TABLE (ARTransactionID integer, ErrorMessage varchar, AlreadyReversed boolean, DebitGLAcctID integer, CreditGLAcctID integer)
+LANGUAGE plpgsql AS $$
+BEGIN
+  PERFORM ClearAppliedPaymentByARTransactionID(a.ARTransactionID, $2, $3), ClearAppliedInterestByARTransactionID(a.ARTransactionID, $3)
+  FROM ARTransactions a WHERE a.ARTransactionID = ANY ($1) AND NOT coalesce(a.Reversed, false) AND NOT coalesce(a.IsDeleted, false);
+  RETURN QUERY
+  SELECT x.id, CASE WHEN a.ARTransactionID IS NULL THEN 'The transaction was not found.' END::varchar,
+         coalesce(a.Reversed, false), a.DebitAccountID, a.CreditAccountID
+  FROM (SELECT DISTINCT unnest($1) AS id) x
+  LEFT JOIN ARTransactions a ON a.ARTransactionID = x.id AND NOT coalesce(a.IsDeleted, false)
+  ORDER BY x.id;
+END $$;
+
+-- McbReversalHandler (table input @ARTransactionIDs, handed over as an array of its IDs) -> "IV": the
+-- invoices that corporate accounting's billing made for the AR entries (MCB_SaveARTLineItemLink), as
+-- Invoice(dr) reads them, one row per invoice, payment and entry: the entry's ID, and each payment
+-- linked to the invoice with its voided flag (none: PaymentID null).
+CREATE OR REPLACE FUNCTION MCB_GetInvoicesByARTransactions(ARTransactionIDs integer[]) RETURNS TABLE (
+  InvoiceID integer, ClientID integer, ClientName varchar, PayeeType integer, PayeeID integer, PayeeName varchar,
+  InvoiceNumber varchar, PONumber varchar, AcctTermID integer, PaymentTypeID integer, ManualCheckNumber varchar, ManualPaymentDate timestamp,
+  CombinePayments boolean, PaymentGLAccountID integer, PaymentCCID integer, VendorNotes text, InvoiceDate timestamp, DueDate timestamp,
+  DateCreated timestamp, LastModified timestamp, Received boolean, ReceivedDate timestamp, Validated boolean, ValidatedDate timestamp,
+  OnHold boolean, OnHoldDate timestamp, APApproved boolean, APApprovedDate timestamp, MgrApproved boolean, MgrApprovedDate timestamp,
+  BoardApproved boolean, BoardApprovedDate timestamp, ReadyToPay boolean, ReadyToPayDate timestamp, Rejected boolean, RejectedDate timestamp,
+  RejectedBy integer, RejectedByName varchar, RejectedReason text, Amount numeric, APPosted boolean, APBasis integer, PostingDate timestamp,
+  Voided boolean, VoidDate timestamp, VoidGLTransactionID integer, ChangeInvoiceID integer, Refund boolean, Recurring boolean,
+  UsePrevAmounts boolean, RecInvCategoryID integer, SchFrequency integer, SchStartDate timestamp, SchEndType integer, SchEndDate timestamp,
+  RecurringDescription varchar, APGLAccountID integer, RentalRemit boolean, GLTransactionID integer,
+  PaymentDate timestamp, PaymentCheckNumber varchar, PaymentAmount numeric,
+  ARTransactionID integer, PaymentID integer, IsPaymentVoided boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT r.*, l.ARTransactionID, p.PaymentID, p.Voided
+  FROM (SELECT DISTINCT k.ARTransactionID, k.InvoiceID FROM MCBARTLineItemLinks k WHERE k.ARTransactionID = ANY ($1) AND NOT k.IsDeleted) l
+  JOIN LATERAL ap_invoicerows(l.InvoiceID) r ON true
+  LEFT JOIN LATERAL (SELECT y.PaymentID, y.Voided FROM LinkInvoiceToPayment lp JOIN Payments y ON y.PaymentID = lp.PaymentID
+                     WHERE lp.InvoiceID = l.InvoiceID AND NOT lp.IsDeleted) p ON true
+  ORDER BY r.InvoiceID, l.ARTransactionID, p.PaymentID
+$$;
