@@ -1423,3 +1423,46 @@ LANGUAGE sql STABLE AS $$
                      WHERE lp.InvoiceID = l.InvoiceID AND NOT lp.IsDeleted) p ON true
   ORDER BY r.InvoiceID, l.ARTransactionID, p.PaymentID
 $$;
+
+-- frmMCBPropagateBillingMatrixTemplate (table input @ClientIDs, handed over as an array of its IDs;
+-- @BillingItemTemplateId) -> "BRI": one row per selected client with the template item's values, the
+-- account number of its GL account (matched against the client's accounts) and its AP posting code.
+-- Open dates come as 1900-01-01, which the propagation stores as none.
+CREATE OR REPLACE FUNCTION MCB_LoadBillingItemTemplatePropagation(ClientIDs integer[], BillingItemTemplateId integer)
+RETURNS TABLE (ClientID integer, ClientName varchar, BillingItemID integer, BillingItemName text, Description text, BillingTypeName text,
+  BillingTypeID integer, CalcType text, BillingAmount numeric, AmountPer numeric, Quantity numeric, Floor numeric, ApPostingCodeId integer,
+  PostingCode varchar, StartDate timestamp, EndDate timestamp, AccountNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName, t.BillingItemID, t.Name, t.Description, bt.BillingTypeName, t.BillingTypeID,
+    CASE t.CalcType WHEN 0 THEN 'Fixed Amount' ELSE 'Amount Per Item' END,
+    CASE t.CalcType WHEN 0 THEN t.FixedAmount ELSE t.AmountPer * greatest(t.ItemCount, 0) END, t.AmountPer, t.ItemCount, t.Floor,
+    t.ApPostingCodeId, pc.PostingCode, coalesce(t.StartDate, '1900-01-01'), coalesce(t.EndDate, '1900-01-01'), a.AccountNumber
+  FROM MCBBillingItems t
+  JOIN Clients c ON c.ClientID = ANY ($1) AND NOT coalesce(c.IsDeleted, false)
+  LEFT JOIN MCBBillingTypes bt ON bt.BillingTypeID = t.BillingTypeID
+  LEFT JOIN PostingCodes pc ON pc.PostingCodeID = t.ApPostingCodeId
+  LEFT JOIN Accounts a ON a.AccountID = t.GLAccountID
+  WHERE t.BillingItemID = $2
+  ORDER BY c.ClientName
+$$;
+
+-- frmMCBPropagateBillingMatrixTemplate (table input @ClientIDs; @AccountID, the template's GL account) -> "GL":
+-- the selected clients' live accounts of the same account type, shown as "number - name".
+CREATE OR REPLACE FUNCTION MCB_LoadExpenseGLAccountsByClientAndAccountType(ClientIDs integer[], AccountID integer)
+RETURNS TABLE (ClientID integer, AccountID integer, AccountNumber varchar, Account varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT a.ClientID, a.AccountID, a.AccountNumber, (a.AccountNumber || ' - ' || coalesce(a.AccountName, ''))::varchar
+  FROM Accounts a
+  WHERE a.ClientID = ANY ($1) AND a.AccountTypeID = (SELECT t.AccountTypeID FROM Accounts t WHERE t.AccountID = $2)
+    AND NOT coalesce(a.IsDeleted, false) AND NOT coalesce(a.Inactive, false)
+  ORDER BY a.ClientID, a.AccountNumber
+$$;
+
+-- frmMCBPropagateBillingMatrixTemplate (table input @ClientIDs) -> "CC": the selected clients' cost centers.
+CREATE OR REPLACE FUNCTION MCB_LoadCostCentersByClients(ClientIDs integer[])
+RETURNS TABLE (ClientID integer, CostCenterID integer, CostCenterName varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT cc.ClientID, cc.CostCenterID, cc.CostCenterName FROM CostCenters cc
+  WHERE cc.ClientID = ANY ($1) AND NOT coalesce(cc.IsDeleted, false)
+  ORDER BY cc.ClientID, cc.CostCenterNumber, cc.CostCenterID
+$$;
