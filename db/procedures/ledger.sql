@@ -1427,11 +1427,12 @@ $$;
 -- frmMCBPropagateBillingMatrixTemplate (table input @ClientIDs, handed over as an array of its IDs;
 -- @BillingItemTemplateId) -> "BRI": one row per selected client with the template item's values, the
 -- account number of its GL account (matched against the client's accounts) and its AP posting code.
--- Open dates come as 1900-01-01, which the propagation stores as none.
+-- Open dates come as 1900-01-01, which the propagation stores as none. The grid's columns are named in the
+-- caller's case (it picks them by name), as are those of the two loads below.
 CREATE OR REPLACE FUNCTION MCB_LoadBillingItemTemplatePropagation(ClientIDs integer[], BillingItemTemplateId integer)
-RETURNS TABLE (ClientID integer, ClientName varchar, BillingItemID integer, BillingItemName text, Description text, BillingTypeName text,
-  BillingTypeID integer, CalcType text, BillingAmount numeric, AmountPer numeric, Quantity numeric, Floor numeric, ApPostingCodeId integer,
-  PostingCode varchar, StartDate timestamp, EndDate timestamp, AccountNumber varchar)
+RETURNS TABLE ("ClientID" integer, "ClientName" varchar, "BillingItemID" integer, "BillingItemName" text, "Description" text, "BillingTypeName" text,
+  "BillingTypeID" integer, "CalcType" text, "BillingAmount" numeric, "AmountPer" numeric, "Quantity" numeric, "Floor" numeric, "ApPostingCodeId" integer,
+  "PostingCode" varchar, "StartDate" timestamp, "EndDate" timestamp, "AccountNumber" varchar)
 LANGUAGE sql STABLE AS $$
   SELECT c.ClientID, c.ClientName, t.BillingItemID, t.Name, t.Description, bt.BillingTypeName, t.BillingTypeID,
     CASE t.CalcType WHEN 0 THEN 'Fixed Amount' ELSE 'Amount Per Item' END,
@@ -1449,7 +1450,7 @@ $$;
 -- frmMCBPropagateBillingMatrixTemplate (table input @ClientIDs; @AccountID, the template's GL account) -> "GL":
 -- the selected clients' live accounts of the same account type, shown as "number - name".
 CREATE OR REPLACE FUNCTION MCB_LoadExpenseGLAccountsByClientAndAccountType(ClientIDs integer[], AccountID integer)
-RETURNS TABLE (ClientID integer, AccountID integer, AccountNumber varchar, Account varchar)
+RETURNS TABLE ("ClientID" integer, "AccountID" integer, "AccountNumber" varchar, "Account" varchar)
 LANGUAGE sql STABLE AS $$
   SELECT a.ClientID, a.AccountID, a.AccountNumber, (a.AccountNumber || ' - ' || coalesce(a.AccountName, ''))::varchar
   FROM Accounts a
@@ -1460,7 +1461,7 @@ $$;
 
 -- frmMCBPropagateBillingMatrixTemplate (table input @ClientIDs) -> "CC": the selected clients' cost centers.
 CREATE OR REPLACE FUNCTION MCB_LoadCostCentersByClients(ClientIDs integer[])
-RETURNS TABLE (ClientID integer, CostCenterID integer, CostCenterName varchar)
+RETURNS TABLE ("ClientID" integer, "CostCenterID" integer, "CostCenterName" varchar)
 LANGUAGE sql STABLE AS $$
   SELECT cc.ClientID, cc.CostCenterID, cc.CostCenterName FROM CostCenters cc
   WHERE cc.ClientID = ANY ($1) AND NOT coalesce(cc.IsDeleted, false)
