@@ -3580,3 +3580,125 @@ BEGIN
   RETURN NEXT 'corporatearaging_totals';
   RETURN NEXT 'corporatearaging_postingcodes';
 END $$;
+
+-- Table-input GL reports
+-- (089 GLReport, GLReportRefined, GLReportByCC, GLReportRefinedByCC, GLTrialBalanceCC: the accounts
+-- and cost centers arrive as arrays of their IDs, first, then ClientID, the range and the fiscal year
+-- start.) Amounts are debit-positive, as in the GL balances above; cost center 0 is "none".
+
+-- The entries of the accounts in a range, each carrying its account's balance before the range
+-- (BalForward) and since the fiscal year start up to the range (FYBalForward); an account with a
+-- balance but no entries in the range gets one row of amount 0 that carries it. With cost centers
+-- (p_ccs not NULL) a key is an account and one of them, else the account alone. A reversal posted
+-- for a voided bill, payment or credit memo names the voided posting in VoidGLTransactionID.
+CREATE OR REPLACE FUNCTION rep_gl_report_entries(p_accounts integer[], p_ccs integer[], p_clientid integer, p_start timestamp, p_end timestamp, p_fystart timestamp)
+RETURNS TABLE (GLID integer, TransactionID integer, VoidGLTransactionID integer, AccountID integer, AccountNumber varchar, AccountName varchar,
+               AccountCategory varchar, AccountType varchar, CostCenterID integer, CostCenterName varchar, PostingDate timestamp, Source integer,
+               Debit boolean, Amount numeric(19,4), Description varchar, LongDescription text, BalForward numeric(19,4), FYBalForward numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  WITH k AS (
+    SELECT a.AccountID, a.AccountNumber::varchar AS AccountNumber, a.AccountName::varchar AS AccountName, ac.CategoryName::varchar AS CategoryName,
+           t.AccountType::varchar AS AccountType, c.cc
+    FROM Accounts a LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+    LEFT JOIN AccountCategories ac ON ac.AcctCategoryID = a.AcctCategoryID
+    CROSS JOIN (SELECT DISTINCT unnest(COALESCE(p_ccs, ARRAY[NULL::integer])) AS cc) c
+    WHERE a.ClientID = p_clientid AND a.AccountID = ANY(p_accounts) AND NOT COALESCE(a.IsDeleted, false)),
+  g AS (
+    SELECT k.AccountID, k.cc, g.GLID, g.TransactionID, g.PostingDate, g.Source, g.Debit, g.Amount, COALESCE(g.CostCenterID, 0) AS CostCenterID,
+           g.Description, g.LongDescription, CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END AS Amt
+    FROM k JOIN GeneralLedger g ON g.AccountID = k.AccountID AND g.ClientID = p_clientid AND NOT COALESCE(g.IsDeleted, false)
+      AND g.PostingDate <= p_end AND (k.cc IS NULL OR COALESCE(g.CostCenterID, 0) = k.cc)),
+  b AS (
+    SELECT k.AccountID, k.cc, COALESCE(sum(g.Amt) FILTER (WHERE g.PostingDate < p_start), 0) AS BalForward,
+           COALESCE(sum(g.Amt) FILTER (WHERE g.PostingDate >= p_fystart AND g.PostingDate < p_start), 0) AS FYBalForward,
+           count(g.GLID) FILTER (WHERE g.PostingDate >= p_start) AS n
+    FROM k LEFT JOIN g ON g.AccountID = k.AccountID AND g.cc IS NOT DISTINCT FROM k.cc GROUP BY 1, 2),
+  v AS (
+    SELECT d.VoidGLTransactionID AS vid, min(d.GLTransactionID) AS oid
+    FROM (SELECT i.VoidGLTransactionID, i.GLTransactionID FROM Invoices i
+          UNION ALL SELECT p.VoidGLTransactionID, p.GLTransactionID FROM Payments p
+          UNION ALL SELECT m.VoidGLTransactionID, m.GLTransactionID FROM VendorCreditMemos m) d
+    WHERE d.VoidGLTransactionID > 0 AND d.GLTransactionID > 0 GROUP BY 1),
+  e AS (
+    SELECT g.GLID, g.TransactionID, COALESCE(v.oid, 0) AS VoidGLTransactionID, k.AccountID, k.AccountNumber, k.AccountName, k.CategoryName, k.AccountType,
+           COALESCE(k.cc, g.CostCenterID) AS CostCenterID, g.PostingDate, g.Source, g.Debit, g.Amount, g.Description::varchar AS Description,
+           g.LongDescription, b.BalForward, b.FYBalForward, k.cc
+    FROM k JOIN b ON b.AccountID = k.AccountID AND b.cc IS NOT DISTINCT FROM k.cc
+    JOIN g ON g.AccountID = k.AccountID AND g.cc IS NOT DISTINCT FROM k.cc AND g.PostingDate >= p_start
+    LEFT JOIN v ON v.vid = g.TransactionID
+    UNION ALL
+    SELECT NULL, 0, 0, k.AccountID, k.AccountNumber, k.AccountName, k.CategoryName, k.AccountType, COALESCE(k.cc, 0), p_start, NULL, NULL, 0, NULL,
+           NULL, b.BalForward, b.FYBalForward, k.cc
+    FROM k JOIN b ON b.AccountID = k.AccountID AND b.cc IS NOT DISTINCT FROM k.cc
+    WHERE b.n = 0 AND (b.BalForward <> 0 OR b.FYBalForward <> 0))
+  SELECT e.GLID, e.TransactionID, e.VoidGLTransactionID, e.AccountID, e.AccountNumber, e.AccountName, e.CategoryName, e.AccountType, e.CostCenterID,
+         cc.CostCenterName::varchar, e.PostingDate, e.Source, e.Debit, e.Amount, e.Description, e.LongDescription, e.BalForward, e.FYBalForward
+  FROM e LEFT JOIN CostCenters cc ON cc.CostCenterID = e.CostCenterID AND e.CostCenterID > 0
+  ORDER BY e.AccountNumber, e.cc, e.PostingDate, e.GLID;
+$$;
+
+-- GLReport, GLReportRefined: @AccountIDs, @ClientID, @StartDate, @EndDate, @FYStartDate -> "GLE".
+CREATE OR REPLACE FUNCTION GetGLReportEntries_New(p_accountids integer[], p_clientid integer, p_start timestamp, p_end timestamp, p_fystart timestamp)
+RETURNS TABLE (GLID integer, TransactionID integer, VoidGLTransactionID integer, AccountID integer, AccountNumber varchar, AccountName varchar,
+               AccountCategory varchar, AccountType varchar, CostCenterID integer, CostCenterName varchar, PostingDate timestamp, Source integer,
+               Debit boolean, Amount numeric(19,4), Description varchar, LongDescription text, BalForward numeric(19,4), FYBalForward numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_gl_report_entries(p_accountids, NULL, p_clientid, p_start, p_end, p_fystart) $$;
+
+-- GLReportRefinedByCC: @AccountIDs, @CostCenterIDs, then the same; the balances of each account and
+-- cost center as BalanceForward and FYBalanceForward.
+CREATE OR REPLACE FUNCTION GetGLReportEntriesCC(p_accountids integer[], p_ccids integer[], p_clientid integer, p_start timestamp, p_end timestamp, p_fystart timestamp)
+RETURNS TABLE (GLID integer, TransactionID integer, VoidGLTransactionID integer, AccountID integer, AccountNumber varchar, AccountName varchar,
+               AccountCategory varchar, AccountType varchar, CostCenterID integer, CostCenterName varchar, PostingDate timestamp, Source integer,
+               Debit boolean, Amount numeric(19,4), Description varchar, LongDescription text, BalanceForward numeric(19,4), FYBalanceForward numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_gl_report_entries(p_accountids, COALESCE(p_ccids, '{}'), p_clientid, p_start, p_end, p_fystart) $$;
+
+-- GLReportByCC: the same (its retained earnings come apart, from the two procedures below).
+CREATE OR REPLACE FUNCTION GetGLReportEntriesCCWRE(p_accountids integer[], p_ccids integer[], p_clientid integer, p_start timestamp, p_end timestamp, p_fystart timestamp)
+RETURNS TABLE (GLID integer, TransactionID integer, VoidGLTransactionID integer, AccountID integer, AccountNumber varchar, AccountName varchar,
+               AccountCategory varchar, AccountType varchar, CostCenterID integer, CostCenterName varchar, PostingDate timestamp, Source integer,
+               Debit boolean, Amount numeric(19,4), Description varchar, LongDescription text, BalanceForward numeric(19,4), FYBalanceForward numeric(19,4))
+LANGUAGE sql STABLE AS $$ SELECT * FROM rep_gl_report_entries(p_accountids, COALESCE(p_ccids, '{}'), p_clientid, p_start, p_end, p_fystart) $$;
+
+-- GLTrialBalanceCC: @CostCenterIDs, @ClientID, @StartDate, @EndDate, @FYStartDate -> "results": each
+-- account of the client with each cost center asked for, as GetGLTrialBalanceData gives an account.
+CREATE OR REPLACE FUNCTION GetGLTrialBalanceDataCC_New(p_ccids integer[], p_clientid integer, p_start timestamp, p_end timestamp, p_fystart timestamp)
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountTypeID integer, AccountType varchar, ParentID integer,
+               CostCenterID integer, CostCenterName varchar, CostCenterNumber integer, BeginBalanceAmount numeric(19,4),
+               FYBeginBalanceAmount numeric(19,4), DebitAmount numeric(19,4), CreditAmount numeric(19,4), CurrentAmount numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT a.AccountID, a.AccountNumber::varchar, a.AccountName::varchar, a.AccountTypeID, t.AccountType::varchar, COALESCE(a.ParentID, 0),
+         c.cc, cc.CostCenterName::varchar, cc.CostCenterNumber,
+         COALESCE(sum(g.Amt) FILTER (WHERE g.PostingDate < p_start), 0),
+         COALESCE(sum(g.Amt) FILTER (WHERE g.PostingDate >= p_fystart AND g.PostingDate < p_start), 0),
+         COALESCE(sum(g.Amount) FILTER (WHERE g.Debit AND g.PostingDate >= p_start), 0),
+         COALESCE(sum(g.Amount) FILTER (WHERE NOT g.Debit AND g.PostingDate >= p_start), 0),
+         COALESCE(sum(g.Amt), 0)
+  FROM Accounts a CROSS JOIN (SELECT DISTINCT unnest(p_ccids) AS cc) c
+  LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+  LEFT JOIN CostCenters cc ON cc.CostCenterID = c.cc AND c.cc > 0
+  LEFT JOIN (SELECT g.AccountID, COALESCE(g.CostCenterID, 0) AS cc, g.PostingDate, g.Debit, g.Amount, CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END AS Amt
+             FROM GeneralLedger g WHERE g.ClientID = p_clientid AND NOT COALESCE(g.IsDeleted, false) AND g.PostingDate <= p_end) g
+    ON g.AccountID = a.AccountID AND g.cc = c.cc
+  WHERE a.ClientID = p_clientid AND NOT COALESCE(a.IsDeleted, false)
+  GROUP BY a.AccountID, a.AccountNumber, a.AccountName, a.AccountTypeID, t.AccountType, a.ParentID, c.cc, cc.CostCenterName, cc.CostCenterNumber, t.DisplayOrder, a.DisplayOrder
+  ORDER BY t.DisplayOrder, a.DisplayOrder, a.AccountNumber, c.cc;
+$$;
+
+-- The retained earnings of each cost center asked for (rep_retained_earnings by cost center):
+-- @CostCenterIDs, @ClientID, @FYStartDate -> "results" (CostCenterID, Amount), in cost center order.
+CREATE OR REPLACE FUNCTION rep_retained_earnings_cc(p_ccids integer[], p_clientid integer, p_fystart timestamp, p_reserve boolean)
+RETURNS TABLE (CostCenterID integer, Amount numeric(19,4)) LANGUAGE sql STABLE AS $$
+  SELECT c.cc, COALESCE(sum(x.Amt), 0)
+  FROM (SELECT DISTINCT unnest(p_ccids) AS cc) c
+  LEFT JOIN (SELECT COALESCE(g.CostCenterID, 0) AS cc, CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END AS Amt
+             FROM GeneralLedger g JOIN Accounts a ON a.AccountID = g.AccountID JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+             WHERE g.ClientID = p_clientid AND NOT COALESCE(g.IsDeleted, false) AND g.PostingDate < p_fystart
+               AND t.AccountType IN ('Income', 'Expense') AND COALESCE(a.Reserve, false) = p_reserve) x ON x.cc = c.cc
+  GROUP BY c.cc ORDER BY c.cc;
+$$;
+
+CREATE OR REPLACE FUNCTION GetRetainedEarningsAmountCC_New(p_ccids integer[], p_clientid integer, p_fystart timestamp)
+RETURNS TABLE (CostCenterID integer, Amount numeric(19,4)) LANGUAGE sql STABLE AS $$ SELECT * FROM rep_retained_earnings_cc(p_ccids, p_clientid, p_fystart, false) $$;
+
+CREATE OR REPLACE FUNCTION GetReserveRetainedEarningsAmountCC_New(p_ccids integer[], p_clientid integer, p_fystart timestamp)
+RETURNS TABLE (CostCenterID integer, Amount numeric(19,4)) LANGUAGE sql STABLE AS $$ SELECT * FROM rep_retained_earnings_cc(p_ccids, p_clientid, p_fystart, true) $$;
