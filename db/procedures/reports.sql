@@ -3580,3 +3580,218 @@ BEGIN
   RETURN NEXT 'corporatearaging_totals';
   RETURN NEXT 'corporatearaging_postingcodes';
 END $$;
+
+-- ---------------------------------------------------------------------------------------------
+-- Table-input reports: the reports that send ID lists as table inputs (a one-column table arrives as
+-- an integer[]; the inputs come first, then the scalar parameters).
+
+-- BudgetLPlanningReportCC: "[BudgetPlanningReport]" (@CostCenterIDs, @ClientID, @CurrentBudgetFYStartDate,
+-- @CurrentBudgetFYEndDate, @CurentBudgetTopDate, @BudgetIDProposedA, @BudgetIDProposedB, @StartYear) -> per selected
+-- cost center (0: none) each income and expense account with a budget line or postings: the actuals of the three
+-- fiscal years before (shown for years from @StartYear on that have an approved budget), the current fiscal year's
+-- approved budget, its actuals through the top date, the projection (those actuals plus the budget of the fiscal
+-- months after the top date's), and the proposed budgets A and B (-1: none) with their line notes. Amounts carry the
+-- account type's sign (debits less credits where DebitPositive, else credits less debits); budget months are 0-11.
+CREATE OR REPLACE FUNCTION BudgetPlanningReport(p_CostCenterIDs integer[], p_ClientID integer, p_FYStart timestamp, p_FYEnd timestamp,
+  p_TopDate timestamp, p_BudgetIDProposedA integer, p_BudgetIDProposedB integer, p_StartYear integer)
+RETURNS TABLE (CostCenterID integer, CostCenterName varchar, AccountTypeID integer, AccountType varchar, DebitPositive boolean,
+  AcctCategoryID integer, CategoryName varchar, AccountID integer, AccountNumber varchar, AccountName varchar,
+  PreviousBudget3Year integer, PreviousBudget2Year integer, PreviousBudget1Year integer, CurrentBudgetYear integer,
+  PreviousBudget3Approved boolean, PreviousBudget2Approved boolean, PreviousBudget1Approved boolean,
+  PreviousActualBudget3 numeric, PreviousActualBudget2 numeric, PreviousActualBudget1 numeric,
+  CurrentYearBudget numeric, CurrentYearActualBudget numeric, CurrentYearProjectedBudget numeric, CurentActualBudgetTopDate timestamp,
+  BudgetIDProposedA integer, BudgetIDProposedB integer, BudgetIDProposedAYear integer, BudgetIDProposedBYear integer,
+  BudgetProposedA numeric, BudgetProposedANote text, BudgetProposedB numeric, BudgetProposedBNote text)
+LANGUAGE sql STABLE AS $$
+  WITH y AS (
+    SELECT extract(year FROM $3)::integer AS cy, $3::date AS fs, ($4::date + 1) AS fe,
+           ((extract(year FROM $5) - extract(year FROM $3)) * 12 + extract(month FROM $5) - extract(month FROM $3) + 1)::integer AS elapsed,
+           (SELECT b.BudgetID FROM Budgets b WHERE b.ClientID = $2 AND b.Year = extract(year FROM $3) AND coalesce(b.Approved, false)
+              AND NOT b.IsDeleted ORDER BY b.BudgetID DESC LIMIT 1) AS cur,
+           coalesce((SELECT b.Year FROM Budgets b WHERE b.BudgetID = $6 AND coalesce($6, 0) > 0 AND NOT b.IsDeleted), -1) AS ya,
+           coalesce((SELECT b.Year FROM Budgets b WHERE b.BudgetID = $7 AND coalesce($7, 0) > 0 AND NOT b.IsDeleted), -1) AS yb),
+  prev AS (
+    SELECT n, y.cy - n AS yr, (y.cy - n >= coalesce($8, 0) AND EXISTS (SELECT 1 FROM Budgets b WHERE b.ClientID = $2 AND b.Year = y.cy - n
+             AND coalesce(b.Approved, false) AND NOT b.IsDeleted)) AS ok
+    FROM y, generate_series(1, 3) n),
+  gl AS (
+    SELECT g.AccountID, coalesce(g.CostCenterID, 0) AS cc,
+           sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END) FILTER (WHERE g.PostingDate >= y.fs - interval '3 years' AND g.PostingDate < y.fe - interval '3 years') AS p3,
+           sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END) FILTER (WHERE g.PostingDate >= y.fs - interval '2 years' AND g.PostingDate < y.fe - interval '2 years') AS p2,
+           sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END) FILTER (WHERE g.PostingDate >= y.fs - interval '1 year' AND g.PostingDate < y.fe - interval '1 year') AS p1,
+           sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END) FILTER (WHERE g.PostingDate >= y.fs AND g.PostingDate <= $5) AS ytd
+    FROM GeneralLedger g, y
+    WHERE g.ClientID = $2 AND NOT coalesce(g.IsDeleted, false) AND g.PostingDate >= y.fs - interval '3 years' AND g.PostingDate < y.fe
+    GROUP BY 1, 2),
+  bud AS (
+    SELECT l.AccountID, coalesce(l.CostCenterID, 0) AS cc,
+           sum(i.Amount) FILTER (WHERE l.BudgetID = y.cur) AS cur,
+           sum(i.Amount) FILTER (WHERE l.BudgetID = y.cur AND i.Month >= y.elapsed) AS rest,
+           sum(i.Amount) FILTER (WHERE l.BudgetID = $6) AS pa, sum(i.Amount) FILTER (WHERE l.BudgetID = $7) AS pb,
+           string_agg(DISTINCT l.Note, '; ') FILTER (WHERE l.BudgetID = $6 AND coalesce(l.Note, '') <> '') AS na,
+           string_agg(DISTINCT l.Note, '; ') FILTER (WHERE l.BudgetID = $7 AND coalesce(l.Note, '') <> '') AS nb
+    FROM BudgetLines l CROSS JOIN y LEFT JOIN BudgetItems i ON i.BudgetLineID = l.BudgetLineID AND NOT i.IsDeleted
+    WHERE NOT l.IsDeleted AND l.BudgetID IN (y.cur, $6, $7)
+    GROUP BY 1, 2),
+  k AS (SELECT gl.AccountID, gl.cc FROM gl UNION SELECT bud.AccountID, bud.cc FROM bud)
+  SELECT k.cc, coalesce(c.CostCenterName, 'NONE')::varchar, t.AccountTypeID, t.AccountType::varchar, coalesce(t.DebitPositive, true),
+         coalesce(ac.AcctCategoryID, 0), coalesce(ac.CategoryName, '')::varchar, a.AccountID, a.AccountNumber::varchar, a.AccountName::varchar,
+         y.cy - 3, y.cy - 2, y.cy - 1, y.cy,
+         (SELECT ok FROM prev WHERE n = 3), (SELECT ok FROM prev WHERE n = 2), (SELECT ok FROM prev WHERE n = 1),
+         s.sg * coalesce(gl.p3, 0), s.sg * coalesce(gl.p2, 0), s.sg * coalesce(gl.p1, 0),
+         coalesce(bud.cur, 0), s.sg * coalesce(gl.ytd, 0), s.sg * coalesce(gl.ytd, 0) + coalesce(bud.rest, 0), $5,
+         $6, $7, y.ya, y.yb, coalesce(bud.pa, 0), coalesce(bud.na, ''), coalesce(bud.pb, 0), coalesce(bud.nb, '')
+  FROM k CROSS JOIN y JOIN Accounts a ON a.AccountID = k.AccountID AND a.ClientID = $2
+    JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID AND t.AccountType IN ('Income', 'Expense', 'Reserve Income', 'Reserve Expense')
+    CROSS JOIN LATERAL (SELECT CASE WHEN coalesce(t.DebitPositive, true) THEN 1 ELSE -1 END AS sg) s
+    LEFT JOIN AccountCategories ac ON ac.AcctCategoryID = a.AcctCategoryID
+    LEFT JOIN CostCenters c ON c.CostCenterID = k.cc
+    LEFT JOIN gl ON gl.AccountID = k.AccountID AND gl.cc = k.cc
+    LEFT JOIN bud ON bud.AccountID = k.AccountID AND bud.cc = k.cc
+  WHERE k.cc = ANY ($1)
+  ORDER BY coalesce(c.CostCenterNumber, 0), k.cc, t.DisplayOrder, t.AccountTypeID, ac.DisplayOrder, coalesce(ac.AcctCategoryID, 0), a.AccountNumber
+$$;
+
+-- The cash application reports: the applications of payments and credits to charges made in the period (Data), and
+-- the payments and credits posted in the period (PaymentData). A payment whose debit account is a bank account is a
+-- payment (IsBankLink), else a credit; PaymentAmount as posted (negative). The charge's credit account is the income
+-- account of an application; a payment's credit account (where an unapplied part stands) is its PaymentAccount and, in
+-- PaymentData, its income account. Cost centers: the charge's for an application, the payment's for a payment.
+CREATE OR REPLACE FUNCTION rpt_cash_application(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp)
+RETURNS TABLE (IsBankLink boolean, IncomeAccountID integer, IncomeAccountNumber varchar, IncomeAccountName varchar,
+  PaymentAccountID integer, PaymentAccountNumber varchar, PaymentAccountName varchar, AccountNumber varchar, AppliedAmount numeric,
+  UnitNumber varchar, LotNumber integer, DisplayName varchar, PaymentAmount numeric, PaymentID integer, ApplicationDate timestamp,
+  PaymentPostingDate timestamp, CostCenterID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(bk.IsBankLink, false), inc.AccountID, inc.AccountNumber::varchar, inc.AccountName::varchar,
+         pa.AccountID, pa.AccountNumber::varchar, pa.AccountName::varchar, ua.AccountNumber::varchar, ap.Amount,
+         u.UnitNumber::varchar, u.LotNumber, o.DisplayName::varchar, p.Amount, p.ARTransactionID, ap.PostingDate, p.PostingDate,
+         coalesce(nullif(c.CCID, 0), c.CostCenterID, 0)
+  FROM AppliedPayments ap JOIN ARTransactions c ON c.ARTransactionID = ap.ARTransChargeID
+    JOIN ARTransactions p ON p.ARTransactionID = ap.ARTransPaymentID
+    JOIN UnitAccounts ua ON ua.UnitAccountID = p.UnitAccountID LEFT JOIN Units u ON u.UnitID = ua.UnitID
+    LEFT JOIN Accounts inc ON inc.AccountID = c.CreditAccountID LEFT JOIN Accounts pa ON pa.AccountID = p.CreditAccountID
+    LEFT JOIN Accounts bk ON bk.AccountID = p.DebitAccountID
+    LEFT JOIN LATERAL (SELECT ct.DisplayName FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID
+                       WHERE l.UnitAccountID = ua.UnitAccountID ORDER BY l.IsPrimary DESC, l.ContactID LIMIT 1) o ON true
+  WHERE p.ClientID = $1 AND NOT coalesce(ap.IsDeleted, false) AND NOT ap.Reversed AND NOT coalesce(p.IsDeleted, false)
+    AND ap.PostingDate BETWEEN $2 AND $3
+  ORDER BY u.UnitNumber, u.LotNumber, p.ARTransactionID, inc.AccountNumber
+$$;
+
+CREATE OR REPLACE FUNCTION rpt_cash_application_payments(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp)
+RETURNS TABLE (IsBankLink boolean, IncomeAccountID integer, IncomeAccountNumber varchar, IncomeAccountName varchar, AccountNumber varchar,
+  PaymentAmount numeric, UnitNumber varchar, LotNumber integer, DisplayName varchar, PaymentID integer, PaymentPostingDate timestamp,
+  CostCenterID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(bk.IsBankLink, false), pa.AccountID, pa.AccountNumber::varchar, pa.AccountName::varchar, ua.AccountNumber::varchar,
+         p.Amount, u.UnitNumber::varchar, u.LotNumber, o.DisplayName::varchar, p.ARTransactionID, p.PostingDate,
+         coalesce(nullif(p.CCID, 0), p.CostCenterID, 0)
+  FROM ARTransactions p JOIN UnitAccounts ua ON ua.UnitAccountID = p.UnitAccountID LEFT JOIN Units u ON u.UnitID = ua.UnitID
+    LEFT JOIN Accounts pa ON pa.AccountID = p.CreditAccountID LEFT JOIN Accounts bk ON bk.AccountID = p.DebitAccountID
+    LEFT JOIN LATERAL (SELECT ct.DisplayName FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID
+                       WHERE l.UnitAccountID = ua.UnitAccountID ORDER BY l.IsPrimary DESC, l.ContactID LIMIT 1) o ON true
+  WHERE p.ClientID = $1 AND p.Amount < 0 AND NOT coalesce(p.IsDeleted, false) AND NOT coalesce(p.Reversed, false)
+    AND coalesce(p.ReversalID, 0) = 0 AND p.PostingDate BETWEEN $2 AND $3
+  ORDER BY u.UnitNumber, u.LotNumber, p.ARTransactionID
+$$;
+
+-- CashApplicationReportCC: "[LoadCashApplicationReportDataCC]" / "[LoadCashApplicationReportPaymentDataCC]" (@CostCenterIDs,
+-- @ClientID, @StartDate, @EndDate) -> the same rows for the selected cost centers.
+CREATE OR REPLACE FUNCTION LoadCashApplicationReportDataCC(p_CostCenterIDs integer[], p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp)
+RETURNS TABLE (IsBankLink boolean, IncomeAccountID integer, IncomeAccountNumber varchar, IncomeAccountName varchar,
+  PaymentAccountID integer, PaymentAccountNumber varchar, PaymentAccountName varchar, AccountNumber varchar, AppliedAmount numeric,
+  UnitNumber varchar, LotNumber integer, DisplayName varchar, PaymentAmount numeric, PaymentID integer, ApplicationDate timestamp,
+  PaymentPostingDate timestamp, CostCenterID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM rpt_cash_application($2, $3, $4) r WHERE r.CostCenterID = ANY ($1)
+$$;
+
+CREATE OR REPLACE FUNCTION LoadCashApplicationReportPaymentDataCC(p_CostCenterIDs integer[], p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp)
+RETURNS TABLE (IsBankLink boolean, IncomeAccountID integer, IncomeAccountNumber varchar, IncomeAccountName varchar, AccountNumber varchar,
+  PaymentAmount numeric, UnitNumber varchar, LotNumber integer, DisplayName varchar, PaymentID integer, PaymentPostingDate timestamp,
+  CostCenterID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM rpt_cash_application_payments($2, $3, $4) r WHERE r.CostCenterID = ANY ($1)
+$$;
+
+-- CashApplicationReport: "[LoadCashApplicationReportData]" / "[LoadCashApplicationReportPaymentData]" (@ClientID, @StartDate,
+-- @EndDate) -> the rows of every cost center.
+CREATE OR REPLACE FUNCTION LoadCashApplicationReportData(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp)
+RETURNS TABLE (IsBankLink boolean, IncomeAccountID integer, IncomeAccountNumber varchar, IncomeAccountName varchar,
+  PaymentAccountID integer, PaymentAccountNumber varchar, PaymentAccountName varchar, AccountNumber varchar, AppliedAmount numeric,
+  UnitNumber varchar, LotNumber integer, DisplayName varchar, PaymentAmount numeric, PaymentID integer, ApplicationDate timestamp,
+  PaymentPostingDate timestamp, CostCenterID integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_cash_application($1, $2, $3) $$;
+
+CREATE OR REPLACE FUNCTION LoadCashApplicationReportPaymentData(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp)
+RETURNS TABLE (IsBankLink boolean, IncomeAccountID integer, IncomeAccountNumber varchar, IncomeAccountName varchar, AccountNumber varchar,
+  PaymentAmount numeric, UnitNumber varchar, LotNumber integer, DisplayName varchar, PaymentID integer, PaymentPostingDate timestamp,
+  CostCenterID integer)
+LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_cash_application_payments($1, $2, $3) $$;
+
+-- ArchitecturalReport: "[LoadArchitecturalItemsReport]" (@PrimaryStatuses, @RequestTypes, @ClientID, @UserID,
+-- @ShowCalUserEntries, @ShowHomeownerEntries, @TakeAllDates, @StartDate, @EndDate, @DateFromOption, @Sort) -> the client's
+-- requests whose primary status (-1 open, -2 approved, -3 rejected) is listed, of the listed request types (none: every
+-- type), entered by staff (CreatedByType 1) and/or homeowners (0) as asked, whose start date (@DateFromOption) or next
+-- action date falls in the range unless all dates are taken; grouped by home, by that date (descending when @Sort).
+CREATE OR REPLACE FUNCTION LoadArchitecturalItemsReport(p_PrimaryStatuses integer[], p_RequestTypes integer[], p_ClientID integer,
+  p_UserID integer, p_ShowCalUserEntries boolean, p_ShowHomeownerEntries boolean, p_TakeAllDates boolean, p_StartDate timestamp,
+  p_EndDate timestamp, p_DateFromOption boolean, p_Sort boolean)
+RETURNS TABLE (ArchitecturalID integer, ApplicationNumber text, UnitID integer, LotNumber integer, UnitNumber varchar, Address varchar,
+  DisplayName varchar, GroupName varchar, StatusText text, ProcessStartDate timestamp, NextActionDate timestamp, RequestTypeID integer,
+  RequestType varchar, PrimaryStatus integer, CreatedByType integer)
+LANGUAGE sql STABLE AS $$
+  SELECT d.ArchitecturalID, d.ApplicationNumber, d.UnitID, d.LotNumber, d.UnitNumber, d.Address,
+         (SELECT ct.DisplayName FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID
+          WHERE l.UnitAccountID = d.UnitAccountID ORDER BY l.IsPrimary DESC, l.ContactID LIMIT 1)::varchar,
+         d.GroupName, d.StatusText, d.ProcessStartDate, d.NextActionDate, d.RequestTypeID, d.RequestType, d.PrimaryStatus, d.CreatedByType
+  FROM ArchitecturalItemDetail d
+  WHERE d.ClientID = $3 AND NOT d.IsDeleted AND d.PrimaryStatus = ANY ($1)
+    AND (coalesce(cardinality($2), 0) = 0 OR d.RequestTypeID = ANY ($2))
+    AND ((coalesce($5, false) AND d.CreatedByType = 1) OR (coalesce($6, false) AND d.CreatedByType = 0))
+    AND (coalesce($7, false) OR (CASE WHEN coalesce($10, true) THEN d.ProcessStartDate ELSE d.NextActionDate END) BETWEEN $8 AND $9)
+  ORDER BY d.LotNumber, d.UnitNumber, d.UnitID,
+           CASE WHEN coalesce($11, false) THEN NULL ELSE CASE WHEN coalesce($10, true) THEN d.ProcessStartDate ELSE d.NextActionDate END END,
+           CASE WHEN coalesce($11, false) THEN CASE WHEN coalesce($10, true) THEN d.ProcessStartDate ELSE d.NextActionDate END END DESC,
+           d.ArchitecturalID
+$$;
+
+-- CTAClientContactReport: "[GetCTAClientContactReport]" (@ClientIDs, @IncludeAll) -> for the listed associations (every one
+-- when @IncludeAll) the current members of their contact groups included in beneficial owner filings: a board member
+-- (ContactType 0, ClientContacts, its primary e-mail) or a homeowner contact.
+CREATE OR REPLACE FUNCTION GetCTAClientContactReport(p_ClientIDs integer[], p_IncludeAll boolean)
+RETURNS TABLE (ClientID integer, ClientName varchar, GroupName varchar, Title varchar, Name varchar, Email varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName::varchar, g.GroupName::varchar, l.Title::varchar,
+         CASE WHEN coalesce(l.ContactType, 0) = 0 THEN cc.Name ELSE ct.DisplayName END::varchar,
+         CASE WHEN coalesce(l.ContactType, 0) = 0
+              THEN (SELECT e.Email FROM Emails e WHERE e.RefType = 25 AND e.RefID = cc.ClientContactID AND NOT e.IsDeleted
+                    ORDER BY coalesce(e.IsPrimary, false) DESC, e.EmailID LIMIT 1)
+              ELSE ct.Email1 END::varchar
+  FROM Clients c JOIN ContactGroups g ON g.ClientID = c.ClientID AND g.IncludeInBeneficialOwnerFilings AND NOT g.IsDeleted
+    JOIN LinkContactToContactGroup l ON l.ContactGroupID = g.GroupID AND NOT coalesce(l.IsDeleted, false)
+    LEFT JOIN ClientContacts cc ON coalesce(l.ContactType, 0) = 0 AND cc.ClientContactID = l.ContactID AND NOT cc.IsDeleted
+    LEFT JOIN Contacts ct ON coalesce(l.ContactType, 0) <> 0 AND ct.ContactID = l.ContactID AND NOT ct.IsDeleted
+  WHERE NOT c.IsDeleted AND (coalesce($2, false) OR c.ClientID = ANY ($1))
+    AND (cc.ClientContactID IS NOT NULL OR ct.ContactID IS NOT NULL)
+    AND (l.StartDate IS NULL OR l.StartDate <= LOCALTIMESTAMP) AND (l.EndDate IS NULL OR l.EndDate >= LOCALTIMESTAMP)
+  ORDER BY c.ClientName, g.GroupName, 5
+$$;
+
+-- MutualPayBankAccountsReport, ApBankAccountReport: "[RPT_MutualPayBankAccounts]" (@ClientIDs, @BankIDs, @InactiveClients,
+-- @TrainingClients) -> the bank accounts (bank-linked GL accounts) of the listed associations at the listed banks (a list
+-- holding 0: all), inactive and training associations only when asked.
+CREATE OR REPLACE FUNCTION RPT_MutualPayBankAccounts(p_ClientIDs integer[], p_BankIDs integer[], p_InactiveClients boolean, p_TrainingClients boolean)
+RETURNS TABLE (ClientID integer, ClientName varchar, ClientCode varchar, AccountNumber varchar, AccountName varchar, BankName varchar,
+  RoutingNumber varchar, BankAccountNumber varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName::varchar, c.ClientCode::varchar, a.AccountNumber::varchar, a.AccountName::varchar, b.Name::varchar,
+         b.RoutingNumber::varchar, a.BankAccountNumber::varchar
+  FROM Accounts a JOIN Clients c ON c.ClientID = a.ClientID JOIN Banks b ON b.BankID = a.BankID
+  WHERE coalesce(a.IsBankLink, false) AND NOT coalesce(a.IsDeleted, false) AND NOT coalesce(a.Inactive, false)
+    AND NOT c.IsDeleted AND NOT coalesce(b.IsDeleted, false)
+    AND (0 = ANY ($1) OR c.ClientID = ANY ($1)) AND (0 = ANY ($2) OR b.BankID = ANY ($2))
+    AND (coalesce($3, false) OR NOT c.InActive) AND (coalesce($4, false) OR NOT c.IsTrainingClient)
+  ORDER BY c.ClientName, a.AccountNumber
+$$;
