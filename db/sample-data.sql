@@ -599,3 +599,36 @@ DO $$ BEGIN
   PERFORM setval(pg_get_serial_sequence('kbcategories', 'kbcatid'), greatest((SELECT max(KBCatID) FROM KBCategories), 1));
   PERFORM setval(pg_get_serial_sequence('kbitems', 'kbitemid'), greatest((SELECT max(KBItemID) FROM KBItems), 1));
 END $$;
+
+-- Sample rows for the table-input reports (budget planning, architectural, CTA client contacts): Willow Creek's
+-- proposed 2027 budget (not approved) beside its approved 2026 one, a fence request on James Carter's home entered by
+-- staff with its first step taken, and the president of its board (a contact group included in beneficial owner filings).
+INSERT INTO Budgets (Year, ClientID, Name, Note, Approved, Locked)
+SELECT 2027, 1, '2027 Proposed Budget', 'For the board''s review', false, false
+WHERE NOT EXISTS (SELECT 1 FROM Budgets WHERE ClientID = 1 AND Year = 2027 AND Name = '2027 Proposed Budget');
+INSERT INTO BudgetLines (BudgetID, AccountID, CostCenterID, Note)
+SELECT b.BudgetID, l.AccountID, 1, l.Note FROM Budgets b,
+  (VALUES (6, 'Assessment raised 5%'), (8, 'New grounds contract')) l (AccountID, Note)
+WHERE b.ClientID = 1 AND b.Year = 2027 AND b.Name = '2027 Proposed Budget' AND NOT EXISTS (SELECT 1 FROM BudgetLines x WHERE x.BudgetID = b.BudgetID);
+INSERT INTO BudgetItems (BudgetID, BudgetLineID, AccountID, Month, Amount)
+SELECT l.BudgetID, l.BudgetLineID, l.AccountID, m, CASE l.AccountID WHEN 6 THEN 157.5 ELSE 475 END
+FROM BudgetLines l JOIN Budgets b ON b.BudgetID = l.BudgetID, generate_series(0, 11) m
+WHERE b.ClientID = 1 AND b.Year = 2027 AND b.Name = '2027 Proposed Budget' AND NOT EXISTS (SELECT 1 FROM BudgetItems x WHERE x.BudgetID = b.BudgetID);
+
+INSERT INTO ArchitecturalTypes (ArchitecturalType) SELECT 'Fence' WHERE NOT EXISTS (SELECT 1 FROM ArchitecturalTypes WHERE ArchitecturalType = 'Fence');
+INSERT INTO ArchitecturalItems (ClientID, GroupID, UnitID, TAcctID, ProcessStartDate, Status, RequestTypeID, PrimaryStatus, CreatedByType, CreatedBy, ModifiedBy)
+SELECT 1, 1, 1, 0, '2026-02-02', 0, t.ID, -1, 1, 1, 1 FROM ArchitecturalTypes t
+WHERE t.ArchitecturalType = 'Fence' AND NOT EXISTS (SELECT 1 FROM ArchitecturalItems WHERE ClientID = 1 AND UnitID = 1 AND ProcessStartDate = '2026-02-02');
+INSERT INTO ArcStepActions (ArcItemID, StepType, StepText, ActionDate, ModifiedBy)
+SELECT a.ArchitecturalID, 0, 'Application received', '2026-02-02', 1 FROM ArchitecturalItems a
+WHERE a.ClientID = 1 AND a.UnitID = 1 AND a.ProcessStartDate = '2026-02-02' AND NOT EXISTS (SELECT 1 FROM ArcStepActions s WHERE s.ArcItemID = a.ArchitecturalID);
+
+INSERT INTO ClientContacts (ClientID, Name, NameOption, City, State, SendLetters, AuthorizedSigner)
+SELECT 1, 'Linda Park', 0, 'Springfield', 'OR', true, true WHERE NOT EXISTS (SELECT 1 FROM ClientContacts WHERE ClientID = 1 AND Name = 'Linda Park');
+INSERT INTO Emails (RefType, RefID, NameOption, Email, EmailType, IsPrimary, IsSecondary)
+SELECT 25, cc.ClientContactID, 0, 'linda.park@example.com', 0, true, false FROM ClientContacts cc
+WHERE cc.ClientID = 1 AND cc.Name = 'Linda Park' AND NOT EXISTS (SELECT 1 FROM Emails e WHERE e.RefType = 25 AND e.RefID = cc.ClientContactID);
+INSERT INTO LinkContactToContactGroup (ContactGroupID, ContactID, Title, StartDate, ContactType, CreatedBy)
+SELECT g.GroupID, cc.ClientContactID, 'President', '2025-01-01', 0, 1 FROM ContactGroups g JOIN ClientContacts cc ON cc.ClientID = g.ClientID AND cc.Name = 'Linda Park'
+WHERE g.ClientID = 1 AND g.GroupName = 'Board of Directors'
+  AND NOT EXISTS (SELECT 1 FROM LinkContactToContactGroup l WHERE l.ContactGroupID = g.GroupID AND l.ContactID = cc.ClientContactID);
