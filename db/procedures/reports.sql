@@ -3733,11 +3733,12 @@ LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_cash_application_payments($1, $2, $3
 -- ArchitecturalReport: "[LoadArchitecturalItemsReport]" (@PrimaryStatuses, @RequestTypes, @ClientID, @UserID,
 -- @ShowCalUserEntries, @ShowHomeownerEntries, @TakeAllDates, @StartDate, @EndDate, @DateFromOption, @Sort) -> the client's
 -- requests whose primary status (-1 open, -2 approved, -3 rejected) is listed, of the listed request types (none: every
--- type), entered by staff (CreatedByType 1) and/or homeowners (0) as asked, whose start date (@DateFromOption) or next
--- action date falls in the range unless all dates are taken; grouped by home, by that date (descending when @Sort).
+-- type), entered by staff (CreatedByType 1) and/or homeowners (0) as asked, whose start date (@DateFromOption 1) or next
+-- action date falls in the range unless all dates are taken (1); grouped by home, by that date (descending when @Sort
+-- is 1). The three flags come as 1/0, the two entry kinds as booleans.
 CREATE OR REPLACE FUNCTION LoadArchitecturalItemsReport(p_PrimaryStatuses integer[], p_RequestTypes integer[], p_ClientID integer,
-  p_UserID integer, p_ShowCalUserEntries boolean, p_ShowHomeownerEntries boolean, p_TakeAllDates boolean, p_StartDate timestamp,
-  p_EndDate timestamp, p_DateFromOption boolean, p_Sort boolean)
+  p_UserID integer, p_ShowCalUserEntries boolean, p_ShowHomeownerEntries boolean, p_TakeAllDates integer, p_StartDate timestamp,
+  p_EndDate timestamp, p_DateFromOption integer, p_Sort integer)
 RETURNS TABLE (ArchitecturalID integer, ApplicationNumber text, UnitID integer, LotNumber integer, UnitNumber varchar, Address varchar,
   DisplayName varchar, GroupName varchar, StatusText text, ProcessStartDate timestamp, NextActionDate timestamp, RequestTypeID integer,
   RequestType varchar, PrimaryStatus integer, CreatedByType integer)
@@ -3750,10 +3751,10 @@ LANGUAGE sql STABLE AS $$
   WHERE d.ClientID = $3 AND NOT d.IsDeleted AND d.PrimaryStatus = ANY ($1)
     AND (coalesce(cardinality($2), 0) = 0 OR d.RequestTypeID = ANY ($2))
     AND ((coalesce($5, false) AND d.CreatedByType = 1) OR (coalesce($6, false) AND d.CreatedByType = 0))
-    AND (coalesce($7, false) OR (CASE WHEN coalesce($10, true) THEN d.ProcessStartDate ELSE d.NextActionDate END) BETWEEN $8 AND $9)
+    AND (coalesce($7, 0) <> 0 OR (CASE WHEN coalesce($10, 1) <> 0 THEN d.ProcessStartDate ELSE d.NextActionDate END) BETWEEN $8 AND $9)
   ORDER BY d.LotNumber, d.UnitNumber, d.UnitID,
-           CASE WHEN coalesce($11, false) THEN NULL ELSE CASE WHEN coalesce($10, true) THEN d.ProcessStartDate ELSE d.NextActionDate END END,
-           CASE WHEN coalesce($11, false) THEN CASE WHEN coalesce($10, true) THEN d.ProcessStartDate ELSE d.NextActionDate END END DESC,
+           CASE WHEN coalesce($11, 0) <> 0 THEN NULL ELSE CASE WHEN coalesce($10, 1) <> 0 THEN d.ProcessStartDate ELSE d.NextActionDate END END,
+           CASE WHEN coalesce($11, 0) <> 0 THEN CASE WHEN coalesce($10, 1) <> 0 THEN d.ProcessStartDate ELSE d.NextActionDate END END DESC,
            d.ArchitecturalID
 $$;
 
