@@ -88,12 +88,13 @@ END $$;
 
 -- The maintenance, violation and architectural viewers' logs: "EXEC [GetViewerLogNotes] <RefType>, <RefID>,
 -- <ShowNonBoardOK>" -> the item's notes (Note, NoteDate), oldest first; without ShowNonBoardOK only
--- those the board may see.
-CREATE OR REPLACE FUNCTION GetViewerLogNotes(p_RefType integer, p_RefID integer, p_ShowNonBoardOK boolean)
+-- those the board may see. ShowNonBoardOK comes as 1/0 from the reports and two viewers, as True/False from the
+-- architectural viewer.
+CREATE OR REPLACE FUNCTION GetViewerLogNotes(p_RefType integer, p_RefID integer, p_ShowNonBoardOK anyelement)
 RETURNS TABLE (NoteID integer, Note text, NoteDate timestamp, BoardMembersOK boolean)
 LANGUAGE sql STABLE AS $$
   SELECT n.NoteID, n.Note, n.NoteDate, n.BoardMembersOK FROM Notes n
-  WHERE n.RefType = $1 AND n.RefID = $2 AND NOT n.IsDeleted AND ($3 OR coalesce(n.BoardMembersOK, false))
+  WHERE n.RefType = $1 AND n.RefID = $2 AND NOT n.IsDeleted AND (lower($3::text) IN ('1', 'true') OR coalesce(n.BoardMembersOK, false))
   ORDER BY n.NoteDate, n.NoteID
 $$;
 
