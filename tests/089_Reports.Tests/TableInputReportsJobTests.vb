@@ -62,6 +62,19 @@ Public Class TableInputReportsJobTests
         End Try
     End Sub
 
+    ' Cash application without cost centers (written to its report file): the month's payments of every cost center,
+    ' unapplied under the receivables.
+    <Fact>
+    Public Sub CashApplication_ShowsTheMonthsPayments()
+        Dim report As New Reports.CashApplicationReport(mCP, 1, #1/1/2026#, #1/31/2026#, "Cash Application Report", "Willow Creek HOA")
+        Run(report)
+        Dim html = IO.File.ReadAllText(report.LocalFilePath)
+        Assert.Contains("James Carter", html)
+        Assert.Contains("Ana Silva", html)
+        Assert.Contains("1200 - Homeowner Receivables", html)
+        Assert.Contains("$250.00", html)
+    End Sub
+
     ' Architectural report: the fence request on James Carter's home with its step taken; a status or an entry kind not
     ' asked for leaves it out.
     <Fact>
