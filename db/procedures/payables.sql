@@ -1760,3 +1760,56 @@ BEGIN
   END IF;
   RETURN QUERY SELECT id_;
 END $$;
+
+-- ===== Payment save with its items as a table input =====
+
+-- 060 SaveFunctionsData.SavePayment, LoadFunctionsData.LoadValidationErrorCodes: "[LoadPaymentValidationErrors]"
+-- with the payment's items (@in_PaymentItems: LineItemID, Amount; a vendor credit's amount negative), @in_PaymentDate,
+-- @in_Override, @in_PaymentType, @in_UserID -> "results": one row (ErrorCode, ErrorText, AllowOverride) for each
+-- check of ValidationErrorCode the items fail; a closed AP period (PAY113) alone may be overridden.
+CREATE OR REPLACE FUNCTION LoadPaymentValidationErrors(in_PaymentItems jsonb, in_PaymentDate timestamp, in_Override boolean,
+  in_PaymentType integer, in_UserID integer) RETURNS TABLE (ErrorCode varchar, ErrorText varchar, AllowOverride boolean)
+LANGUAGE sql STABLE AS $$
+  WITH items AS (
+    SELECT x.lineitemid, coalesce(x.amount, 0) AS amount FROM jsonb_to_recordset(coalesce($1, '[]'::jsonb)) AS x(lineitemid integer, amount numeric)),
+  lines AS (
+    SELECT it.amount, l.Amount AS LineAmount, i.InvoiceID, i.ClientID, i.InvoiceDate, coalesce(i.Voided, false) AS Voided,
+      (SELECT coalesce(sum(ap.Amount), 0) FROM AppliedPaymentsAP ap JOIN Payments p ON p.PaymentID = ap.PaymentID
+       WHERE ap.LineItemID = l.LineItemID AND NOT ap.IsDeleted AND NOT p.Voided AND NOT p.IsDeleted) AS Applied
+    FROM items it
+    LEFT JOIN InvoiceLineItems l ON l.LineItemID = it.lineitemid AND NOT coalesce(l.IsDeleted, false)
+    LEFT JOIN Invoices i ON i.InvoiceID = l.InvoiceID AND NOT coalesce(i.IsDeleted, false))
+  SELECT 'PAY119'::varchar, NULL::varchar, false WHERE NOT EXISTS (SELECT 1 FROM items)
+  UNION ALL SELECT 'PAY120', NULL, false WHERE $2 IS NULL
+  UNION ALL SELECT 'PAY101', NULL, false WHERE EXISTS (SELECT 1 FROM lines WHERE InvoiceID IS NULL)
+  UNION ALL SELECT 'PAY103', NULL, false WHERE EXISTS (SELECT 1 FROM lines WHERE amount = 0)
+  UNION ALL SELECT 'PAY106', NULL, false WHERE (SELECT sum(amount) FROM items) < 0 AND coalesce($4, 0) <> -4
+  UNION ALL SELECT 'PAY107', NULL, false WHERE EXISTS (SELECT 1 FROM lines WHERE Voided)
+  UNION ALL SELECT 'PAY104', NULL, false WHERE EXISTS (SELECT 1 FROM lines WHERE InvoiceID IS NOT NULL AND abs(amount) > abs(LineAmount - Applied))
+  UNION ALL SELECT 'PAY109', NULL, false WHERE EXISTS (SELECT 1 FROM lines WHERE $2::date < InvoiceDate::date)
+  UNION ALL SELECT 'PAY113', NULL, true
+  WHERE EXISTS (SELECT 1 FROM lines n JOIN ClientClosings c ON c.ClientID = n.ClientID AND c.ClosingType = 1 AND NOT c.IsDeleted
+                WHERE $2::date <= c.ClosingDate::date)
+$$;
+
+-- 060 SaveFunctionsData.SavePayment: "[AP_SavePayment]" with the payment's items (@in_PaymentItems, as above), then
+-- SavePayment's values, @in_VoidGLTransactionID and @in_Override -> NewID. A new payment whose items fail a check
+-- (unless all of them may be overridden and @in_Override is set) is not saved: the error says PAY999, and the caller
+-- then reads the checks from LoadPaymentValidationErrors.
+CREATE OR REPLACE FUNCTION AP_SavePayment(in_PaymentItems jsonb, PaymentID integer, ClientID integer, PaymentGLAccountID integer, PaymentCCID integer,
+  PayeeName text, PayeeType integer, PayeeID integer, PaymentType integer, CheckNumber bigint, Amount numeric, PaymentDate timestamp, Memo text,
+  PayeeAddress text, Printed boolean, GLTransactionID integer, APBasis integer, Voided boolean, BatchID integer, Manual boolean,
+  FromAPI boolean, ManualCheckNumSeries integer, UserID integer, in_VoidGLTransactionID integer, in_Override boolean)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE id_ integer;
+BEGIN
+  IF coalesce($2, 0) <= 0 AND EXISTS (SELECT 1 FROM LoadPaymentValidationErrors($1, $12, $25, $9, $23) e
+                                      WHERE NOT e.AllowOverride OR NOT coalesce($25, false)) THEN
+    RAISE EXCEPTION 'PAY999: the payment failed its validation.';
+  END IF;
+  SELECT s.NewID INTO id_ FROM SavePayment($2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, $14, $15, $16, $17, $18, $19, $20, $21, $22, $23) s;
+  UPDATE Payments p SET VoidGLTransactionID = coalesce($24, 0),
+    VoidDate = CASE WHEN coalesce($18, false) THEN coalesce(p.VoidDate, LOCALTIMESTAMP) END
+  WHERE p.PaymentID = id_;
+  RETURN QUERY SELECT id_;
+END $$;
