@@ -31,7 +31,8 @@ CREATE OR REPLACE FUNCTION ap_invoicerows(InvoiceID integer) RETURNS TABLE (
   Voided boolean, VoidDate timestamp, VoidGLTransactionID integer, ChangeInvoiceID integer, Refund boolean, Recurring boolean,
   UsePrevAmounts boolean, RecInvCategoryID integer, SchFrequency integer, SchStartDate timestamp, SchEndType integer, SchEndDate timestamp,
   RecurringDescription varchar, APGLAccountID integer, RentalRemit boolean, GLTransactionID integer,
-  PaymentDate timestamp, PaymentCheckNumber varchar, PaymentAmount numeric)
+  PaymentDate timestamp, PaymentCheckNumber varchar, PaymentAmount numeric, RefNum varchar, AmountPaid numeric, RemainingAmount numeric,
+  RejectedByRefType integer)
 LANGUAGE sql STABLE AS $$
   SELECT i.InvoiceID, i.ClientID, c.ClientName, i.PayeeType, i.PayeeID, ap_payeename(i.PayeeType, i.PayeeID),
     i.InvoiceNumber, i.PONumber, i.AcctTermID, i.PaymentTypeID, i.ManualCheckNumber, i.ManualPaymentDate,
@@ -43,12 +44,14 @@ LANGUAGE sql STABLE AS $$
     i.Voided, i.VoidDate, i.VoidGLTransactionID, i.ChangeInvoiceID, i.Refund, i.Recurring,
     i.UsePrevAmounts, i.RecInvCategoryID, i.SchFrequency, i.SchStartDate, i.SchEndType, i.SchEndDate,
     i.RecurringDescription, i.APGLAccountID, i.RentalRemit, i.GLTransactionID,
-    p.PaymentDate, p.CheckNumber::varchar, p.Amount
+    p.PaymentDate, p.CheckNumber::varchar, p.Amount, i.RefNumber, coalesce(ap.Paid, 0), i.Amount - coalesce(ap.Paid, 0), NULL::integer
   FROM Invoices i
   LEFT JOIN Clients c ON c.ClientID = i.ClientID
   LEFT JOIN Employees e ON e.EmployeeID = i.RejectedBy
   LEFT JOIN LATERAL (SELECT py.PaymentDate, py.CheckNumber, py.Amount FROM LinkInvoiceToPayment l JOIN Payments py ON py.PaymentID = l.PaymentID
                      WHERE l.InvoiceID = i.InvoiceID AND NOT l.IsDeleted AND NOT py.Voided ORDER BY py.PaymentDate DESC, py.PaymentID DESC LIMIT 1) p ON true
+  LEFT JOIN LATERAL (SELECT sum(a.Amount) AS Paid FROM AppliedPaymentsAP a JOIN Payments py ON py.PaymentID = a.PaymentID
+                     WHERE a.InvoiceID = i.InvoiceID AND NOT a.IsDeleted AND NOT py.Voided AND NOT py.IsDeleted) ap ON true
   WHERE ($1 IS NULL OR i.InvoiceID = $1) AND NOT i.IsDeleted
 $$;
 
@@ -1530,8 +1533,14 @@ CREATE OR REPLACE FUNCTION GetLineItemsByInvoiceID(InvoiceID integer) RETURNS TA
   ExpenseGLAccountID integer, ExpenseAccount text, Amount numeric, CostCenterID integer, CostCenterName varchar, Quantity numeric,
   UnitOfMeasure varchar, UnitPrice numeric, Is1099Item boolean, Adjustment numeric, WorkOrderNumber varchar, PostingDate timestamp,
   VendorCredit boolean, ManualVendorCredit boolean, AmountApplied numeric, RemainingBalance numeric, RecNextAmount numeric,
-  ROUnitAccountID integer, UnitID integer, PostingCodeID integer, GLTransactionID integer)
-LANGUAGE sql STABLE AS $$ SELECT * FROM LoadInvoiceLineItems($1) $$;
+  ROUnitAccountID integer, UnitID integer, PostingCodeID integer, GLTransactionID integer, ROUnitID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT l.LineItemID, l.InvoiceID, l.InvoiceNumber, l.VendorCodeID, l.VendorCode, l.Description, coalesce(l.LongDescription, ''),
+    l.ExpenseGLAccountID, l.ExpenseAccount, l.Amount, l.CostCenterID, l.CostCenterName, l.Quantity,
+    coalesce(l.UnitOfMeasure, ''), l.UnitPrice, l.Is1099Item, l.Adjustment, coalesce(l.WorkOrderNumber, ''), l.PostingDate,
+    l.VendorCredit, l.ManualVendorCredit, l.AmountApplied, l.RemainingBalance, l.RecNextAmount, l.ROUnitAccountID, l.UnitID, l.PostingCodeID, l.GLTransactionID, l.UnitID
+  FROM LoadInvoiceLineItems($1) l
+$$;
 -- 060: "[LoadInvoiceActions]" @InvoiceID -> the actions taken on it; "[SaveInvoiceAction]" -> NewID.
 CREATE OR REPLACE FUNCTION LoadInvoiceActions(InvoiceID integer) RETURNS TABLE (ActionID integer, InvoiceID integer, StageID integer, ActionType integer,
   DateActionTaken timestamp, ActionText varchar, Reversed boolean, ReversalID integer, GLTransactionID integer, TakenBy integer, TakenByEmployeeName text)
