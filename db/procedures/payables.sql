@@ -1509,15 +1509,19 @@ BEGIN
   RETURN QUERY SELECT id_;
 END $$;
 -- 060: "[AP_LoadPaymentWorkflowDefinition]" @ClientID / "[AP_LoadPaymentWorkflowDefinitions]" -> the workflows.
-CREATE OR REPLACE FUNCTION AP_LoadPaymentWorkflowDefinition(ClientID integer) RETURNS SETOF PaymentWorkflowDefinitions
-LANGUAGE sql STABLE AS $$ SELECT w.* FROM PaymentWorkflowDefinitions w WHERE w.ClientID = $1 AND NOT w.IsDeleted ORDER BY w.WorkflowID LIMIT 1 $$;
-CREATE OR REPLACE FUNCTION AP_LoadPaymentWorkflowDefinitions() RETURNS SETOF PaymentWorkflowDefinitions
-LANGUAGE sql STABLE AS $$ SELECT w.* FROM PaymentWorkflowDefinitions w WHERE NOT w.IsDeleted ORDER BY w.ClientID $$;
+-- (APOldWorkflowDefinition(dr) reads the association's APBasis with them.)
+CREATE OR REPLACE VIEW APWorkflowRow AS
+  SELECT w.*, c.APBasis FROM PaymentWorkflowDefinitions w LEFT JOIN Clients c ON c.ClientID = w.ClientID WHERE NOT w.IsDeleted;
+CREATE OR REPLACE FUNCTION AP_LoadPaymentWorkflowDefinition(ClientID integer) RETURNS SETOF APWorkflowRow
+LANGUAGE sql STABLE AS $$ SELECT w.* FROM APWorkflowRow w WHERE w.ClientID = $1 ORDER BY w.WorkflowID LIMIT 1 $$;
+CREATE OR REPLACE FUNCTION AP_LoadPaymentWorkflowDefinitions() RETURNS SETOF APWorkflowRow
+LANGUAGE sql STABLE AS $$ SELECT w.* FROM APWorkflowRow w ORDER BY w.ClientID $$;
 -- 060: "[AP_LoadBoardAdvancedOptions]" @ClientID / "[AP_LoadAllBoardAdvancedOptions]" -> board approval counts.
-CREATE OR REPLACE FUNCTION AP_LoadBoardAdvancedOptions(ClientID integer) RETURNS TABLE (ClientID integer, BoardApprovedNum integer, AllowBoardApprovedOverride boolean)
-LANGUAGE sql STABLE AS $$ SELECT w.ClientID, w.BoardApprovedNum, w.AllowBoardApprovedOverride FROM PaymentWorkflowDefinitions w WHERE w.ClientID = $1 AND NOT w.IsDeleted $$;
-CREATE OR REPLACE FUNCTION AP_LoadAllBoardAdvancedOptions() RETURNS TABLE (ClientID integer, BoardApprovedNum integer, AllowBoardApprovedOverride boolean)
-LANGUAGE sql STABLE AS $$ SELECT w.ClientID, w.BoardApprovedNum, w.AllowBoardApprovedOverride FROM PaymentWorkflowDefinitions w WHERE NOT w.IsDeleted $$;
+-- (APOldBoardAdvancedOptions(dr): ID, ClientID, Threshold, AllAccounts, SelectedAccounts.)
+CREATE OR REPLACE FUNCTION AP_LoadBoardAdvancedOptions(ClientID integer) RETURNS SETOF BoardAdvancedOptions
+LANGUAGE sql STABLE AS $$ SELECT b.* FROM BoardAdvancedOptions b WHERE b.ClientID = $1 ORDER BY b.ID $$;
+CREATE OR REPLACE FUNCTION AP_LoadAllBoardAdvancedOptions() RETURNS SETOF BoardAdvancedOptions
+LANGUAGE sql STABLE AS $$ SELECT b.* FROM BoardAdvancedOptions b ORDER BY b.ClientID, b.ID $$;
 
 -- 060: "[LoadInvoiceByInvoiceID]" @InvoiceID; "[APTEST_LoadInvoices]" -> invoices.
 CREATE OR REPLACE FUNCTION LoadInvoiceByInvoiceID(InvoiceID integer) RETURNS SETOF APInvoiceRow
@@ -1613,15 +1617,35 @@ BEGIN
 END $$;
 
 -- 060 lookups of the invoice entry of the new AP process.
-CREATE OR REPLACE FUNCTION LoadClientsforInvoice(UserID integer) RETURNS SETOF Clients
-LANGUAGE sql STABLE AS $$ SELECT c.* FROM Clients c ORDER BY c.ClientName $$;
-CREATE OR REPLACE FUNCTION LoadClientforInvoice(ClientID integer) RETURNS SETOF Clients
-LANGUAGE sql STABLE AS $$ SELECT c.* FROM Clients c WHERE c.ClientID = $1 $$;
+-- APClientDisplay(dr): the association's AP values; ForceCostCenters is its CostCenters setting.
+CREATE OR REPLACE FUNCTION ap_invoiceclients(ClientID integer) RETURNS TABLE (ClientID integer, ClientName varchar, ClientCode varchar, MainModule integer,
+  APBasis integer, APGLAccountID integer, EnableCentralDisbursing boolean, ForceCostCenters boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName, c.ClientCode, c.MainModule, c.APBasis, c.APGLAccountID, c.EnableCentralDisbursing, c.CostCenters
+  FROM Clients c WHERE $1 IS NULL OR c.ClientID = $1 ORDER BY c.ClientName
+$$;
+-- 060 LoadAPInvoiceClients / LoadAPInvoiceClient: the associations ("Clients") and the vendors assigned to them ("Clients1":
+-- ClientID, VendorID), two result sets handed over as cursors.
+CREATE OR REPLACE FUNCTION ap_invoiceclientcursors(ClientID integer, Prefix text) RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+BEGIN
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = $2 || '_c') THEN EXECUTE 'CLOSE ' || $2 || '_c'; END IF;
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = $2 || '_v') THEN EXECUTE 'CLOSE ' || $2 || '_v'; END IF;
+  EXECUTE format('DECLARE %s_c CURSOR WITH HOLD FOR SELECT * FROM ap_invoiceclients(%s)', $2, coalesce($1::text, 'NULL'));
+  EXECUTE format('DECLARE %s_v CURSOR WITH HOLD FOR SELECT a.RefID AS ClientID, a.VendorID FROM VendorAssignments a
+    WHERE a.RefType = 1 AND NOT coalesce(a.DoNotAllow, false) AND (%s IS NULL OR a.RefID = %s) ORDER BY a.RefID, a.VendorID',
+    $2, coalesce($1::text, 'NULL'), coalesce($1::text, 'NULL'));
+  RETURN NEXT $2 || '_c';
+  RETURN NEXT $2 || '_v';
+END $$;
+CREATE OR REPLACE FUNCTION LoadClientsforInvoice(UserID integer) RETURNS SETOF refcursor
+LANGUAGE sql AS $$ SELECT ap_invoiceclientcursors(NULL, 'loadclientsforinvoice') $$;
+CREATE OR REPLACE FUNCTION LoadClientforInvoice(ClientID integer) RETURNS SETOF refcursor
+LANGUAGE sql AS $$ SELECT ap_invoiceclientcursors($1, 'loadclientforinvoice') $$;
 CREATE OR REPLACE FUNCTION LoadAssignedClientsShortNew(UserID integer) RETURNS TABLE (ClientID integer, ClientName varchar, ClientCode varchar)
 LANGUAGE sql STABLE AS $$ SELECT c.ClientID, c.ClientName, c.ClientCode FROM Clients c ORDER BY c.ClientName $$;
 CREATE OR REPLACE FUNCTION LoadLineItemGLAccountsforInvoice(UserID integer) RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar,
-  AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer)
-LANGUAGE sql STABLE AS $$ SELECT g.* FROM Clients c, LATERAL ap_glaccounts(c.ClientID, 0) g $$;
+  AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer, IsExpense boolean, Description text)
+LANGUAGE sql STABLE AS $$ SELECT g.*, g.AccountTypeID = 5, g.DisplayName FROM Clients c, LATERAL ap_glaccounts(c.ClientID, 0) g $$;
 CREATE OR REPLACE FUNCTION APLoadInvoicePaymentGLAccounts() RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar,
   AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer)
 LANGUAGE sql STABLE AS $$ SELECT g.* FROM Clients c, LATERAL ap_glaccounts(c.ClientID, 3) g $$;
