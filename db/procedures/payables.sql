@@ -1647,8 +1647,13 @@ CREATE OR REPLACE FUNCTION LoadLineItemGLAccountsforInvoice(UserID integer) RETU
   AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer, IsExpense boolean, Description text)
 LANGUAGE sql STABLE AS $$ SELECT g.*, g.AccountTypeID = 5, g.DisplayName FROM Clients c, LATERAL ap_glaccounts(c.ClientID, 0) g $$;
 CREATE OR REPLACE FUNCTION APLoadInvoicePaymentGLAccounts() RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar,
-  AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer)
-LANGUAGE sql STABLE AS $$ SELECT g.* FROM Clients c, LATERAL ap_glaccounts(c.ClientID, 3) g $$;
+  AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer, IsExpense boolean, Description text,
+  UseAdvancedIntegration integer)
+LANGUAGE sql STABLE AS $$
+  SELECT g.AccountID, g.ClientID, g.AccountNumber, g.AccountName, g.DisplayName, g.AccountTypeID, g.Budgeted, g.IsBankLink, coalesce(g.BankID, 0),
+    g.AccountTypeID = 5, g.DisplayName, coalesce(b.UseAdvancedIntegration, 0)
+  FROM Clients c, LATERAL ap_glaccounts(c.ClientID, 3) g LEFT JOIN Banks b ON b.BankID = g.BankID
+$$;
 CREATE OR REPLACE FUNCTION APLoadClientAccounts(ClientID integer) RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar,
   AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer)
 LANGUAGE sql STABLE AS $$ SELECT * FROM ap_glaccounts($1, 0) $$;
@@ -1656,15 +1661,28 @@ CREATE OR REPLACE FUNCTION LoadCostCentersforInvoice(UserID integer) RETURNS TAB
 LANGUAGE sql STABLE AS $$ SELECT cc.CostCenterID, cc.ClientID, cc.CostCenterNumber, cc.CostCenterName FROM CostCenters cc WHERE NOT cc.IsDeleted ORDER BY cc.ClientID, cc.CostCenterNumber $$;
 CREATE OR REPLACE FUNCTION LoadPaymentTermsforInvoice() RETURNS TABLE (AcctTermID integer, AcctTerm varchar, Days integer, IsDefault boolean)
 LANGUAGE sql STABLE AS $$ SELECT * FROM LoadAcctTerms() $$;
-CREATE OR REPLACE FUNCTION LoadPayeesforInvoice(IncludeVendorAddress boolean, UserID integer) RETURNS TABLE (PayeeID integer, PayeeType integer, PayeeName varchar, PayeeCode varchar)
+-- APPayee(dr) / APPayee(dr, true): a payee with its code, association, accepted payment types, 1099 flag and address.
+CREATE OR REPLACE FUNCTION ap_invoicepayees(PayeeID integer, PayeeType integer) RETURNS TABLE (PayeeID integer, PayeeType integer, PayeeName varchar,
+  PayeeCode varchar, ClientID integer, PaymentTypesAccepted integer, Requires1099 integer, InsuranceStatus integer, Address1 varchar, Address2 varchar,
+  City varchar, State varchar, Zip varchar, Country varchar, UnitNumber varchar)
 LANGUAGE sql STABLE AS $$
-  SELECT v.VendorID, 14, v.CompanyName, v.VendorCode FROM Vendors v WHERE NOT v.IsDeleted
-  UNION ALL SELECT o.PayeeID, 402, o.PayeeName, NULL FROM OtherPayees o WHERE NOT o.IsDeleted ORDER BY 3
+  SELECT v.VendorID, 14, v.CompanyName, coalesce(v.VendorCode, ''), 0, coalesce(v.PaymentTypesAccepted, 0), CASE WHEN v.Requires1099 THEN 1 ELSE 0 END, 0,
+    v.Address1, v.Address2, v.City, v.State, v.Zip, v.Country, NULL::varchar
+  FROM Vendors v WHERE NOT v.IsDeleted AND coalesce($2, 14) = 14 AND ($1 IS NULL OR v.VendorID = $1)
+  UNION ALL
+  SELECT o.PayeeID, 402, o.PayeeName, '', coalesce(o.ClientID, 0), 0, CASE WHEN o.Is1099 THEN 1 ELSE 0 END, 0,
+    o.Address1, o.Address2, o.City, o.State, o.Zip, o.Country, NULL
+  FROM OtherPayees o WHERE NOT o.IsDeleted AND coalesce($2, 402) = 402 AND ($1 IS NULL OR o.PayeeID = $1)
+  UNION ALL
+  SELECT $1, 13, a.PayeeName, '', 0, 0, 0, 0, a.Address1, a.Address2, a.City, a.State, a.Zip, a.Country, a.UnitNumber
+  FROM GetPayeeAddress(13, $1) a WHERE $2 = 13
+  ORDER BY 3
 $$;
-CREATE OR REPLACE FUNCTION LoadPayeeforInvoice(PayeeID integer, PayeeType integer) RETURNS TABLE (PayeeName varchar, Address1 varchar, Address2 varchar,
-  City varchar, State varchar, Zip varchar, Country varchar, UnitNumber varchar, RemitAddress1 varchar, RemitAddress2 varchar, RemitCity varchar,
-  RemitState varchar, RemitZip varchar, RemitCountry varchar)
-LANGUAGE sql STABLE AS $$ SELECT * FROM GetPayeeAddress($2, $1) $$;
+CREATE OR REPLACE VIEW ap_invoicepayees_row AS SELECT * FROM ap_invoicepayees(NULL, NULL) WHERE false;
+CREATE OR REPLACE FUNCTION LoadPayeesforInvoice(IncludeVendorAddress boolean, UserID integer) RETURNS SETOF ap_invoicepayees_row
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_invoicepayees(NULL, NULL) $$;
+CREATE OR REPLACE FUNCTION LoadPayeeforInvoice(PayeeID integer, PayeeType integer) RETURNS SETOF ap_invoicepayees_row
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_invoicepayees($1, $2) $$;
 CREATE OR REPLACE FUNCTION LoadAcceptedPaymentTypesforInvoice() RETURNS TABLE (VendorID integer, Bitmask integer)
 LANGUAGE sql STABLE AS $$ SELECT v.VendorID, v.PaymentTypesAccepted FROM Vendors v WHERE NOT v.IsDeleted $$;
 CREATE OR REPLACE FUNCTION AP_GetLastPaymentInfoForClient(ClientID integer) RETURNS TABLE (ClientID integer, AccountID integer, CCID integer)
