@@ -599,3 +599,11 @@ DO $$ BEGIN
   PERFORM setval(pg_get_serial_sequence('kbcategories', 'kbcatid'), greatest((SELECT max(KBCatID) FROM KBCategories), 1));
   PERFORM setval(pg_get_serial_sequence('kbitems', 'kbitemid'), greatest((SELECT max(KBItemID) FROM KBItems), 1));
 END $$;
+
+-- Paying invoices (frmInvoicePaymentsNewAP, APInvoiceEntry.PostPayment): an invoice of Willow Creek HOA (cash basis) that
+-- is approved and ready to pay by check from its operating cash (account 1), with its line, as the invoice entry saves them.
+INSERT INTO Invoices (ClientID, PayeeType, PayeeID, InvoiceNumber, InvoiceDate, DueDate, PostingDate, Amount, APGLAccountID, PaymentTypeID,
+                      PaymentGLAccountID, PaymentCCID, Received, ReceivedDate, APApproved, APApprovedDate, ReadyToPay, ReadyToPayDate, CreatedBy)
+VALUES (1, 14, 1, 'GL-1002', '2026-02-01', '2026-03-03', '2026-02-01', 300, 4, 1, 1, 1, true, '2026-02-02', true, '2026-02-03', true, '2026-02-03', 1);
+INSERT INTO InvoiceLineItems (InvoiceID, PostingDate, Description, Quantity, UnitPrice, Amount, ExpenseGLAccountID, CostCenterID)
+SELECT InvoiceID, '2026-02-01', 'February grounds maintenance', 1, 300, 300, 8, 1 FROM Invoices WHERE InvoiceNumber = 'GL-1002';

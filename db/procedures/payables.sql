@@ -1864,3 +1864,11 @@ BEGIN
   WHERE p.PaymentID = id_;
   RETURN QUERY SELECT id_;
 END $$;
+
+-- 060 LoadFunctionsData.GetNextCheckNumber (APInvoiceEntry.PostPayment): "SELECT dbo.GetNextCheckNum(<ClientID>, <AccountID>)" -> the
+-- next number of the bank account's checks (as SavePayment numbers them); with no account, of the association's.
+CREATE OR REPLACE FUNCTION GetNextCheckNum(ClientID integer, AccountID integer) RETURNS bigint
+LANGUAGE sql STABLE AS $$
+  SELECT greatest(coalesce(max(ap_checknum(p.CheckNumber::text)) + 1, 0), coalesce((SELECT a.StartingCheckNumber FROM Accounts a WHERE a.AccountID = $2), 1), 1)
+  FROM Payments p WHERE NOT p.IsDeleted AND CASE WHEN coalesce($2, 0) > 0 THEN p.PaymentGLAccountID = $2 ELSE p.ClientID = $1 END
+$$;
