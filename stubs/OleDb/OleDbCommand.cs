@@ -105,9 +105,11 @@ namespace System.Data.OleDb
         public override string GetName(int ordinal) => _inner.GetName(ordinal);
         public override int GetOrdinal(string name) => _inner.GetOrdinal(name);
         public override string GetDataTypeName(int ordinal) => _inner.GetDataTypeName(ordinal);
-        public override Type GetFieldType(int ordinal) => _inner.GetFieldType(ordinal);
-        public override object GetValue(int ordinal) => _inner.GetValue(ordinal);
-        public override int GetValues(object[] values) => _inner.GetValues(values);
+        // The data host's tinyint (a System.Byte) is PostgreSQL's one-byte "char" (a procedure hands one over as <value>::"char"): it reads as a byte.
+        public override Type GetFieldType(int ordinal) { var t = _inner.GetFieldType(ordinal); return t == typeof(char) ? typeof(byte) : t; }
+        public override object GetValue(int ordinal) => TinyInt(_inner.GetValue(ordinal));
+        public override int GetValues(object[] values) { int n = _inner.GetValues(values); for (int i = 0; i < n; i++) values[i] = TinyInt(values[i]); return n; }
+        private static object TinyInt(object value) => value is char c ? (object)(byte)c : value;
         public override bool IsDBNull(int ordinal) => _inner.IsDBNull(ordinal);
         public override bool GetBoolean(int ordinal) => Convert.ToBoolean(_inner.GetValue(ordinal));
         public override byte GetByte(int ordinal) => Convert.ToByte(_inner.GetValue(ordinal));
