@@ -5478,6 +5478,7 @@ CREATE TABLE IF NOT EXISTS InvoiceActions (
   ReversalID integer NOT NULL DEFAULT 0,
   GLTransactionID integer NOT NULL DEFAULT 0,
   TakenBy integer,
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP,
   IsDeleted boolean NOT NULL DEFAULT false
 );
 

@@ -332,7 +332,7 @@ CREATE OR REPLACE FUNCTION ap_paymentrows(PaymentID integer, InvoiceID integer) 
   Manual boolean, FromAPI boolean, AcceptedAPI boolean, StopPayment boolean, StopPaymentBy integer, StopPaymentDate timestamp, StopPaymentReason varchar,
   Reconciled boolean, InvoiceID integer, InvoiceNumber varchar, ILICostCenterID integer, ILIDescription varchar, PostingCodeID integer, TAcctID integer,
   MCBClientID integer, State_ integer, ELMENIATransactionID varchar, AvidPaymentId varchar, IsAvidFinalState boolean, BatchPaymentStatus integer,
-  SubmissionDate timestamp, SubmissionDateOffset integer, VendorCode varchar, Description varchar, PostedDate timestamp)
+  SubmissionDate timestamp, SubmissionDateOffset integer, VendorCode varchar, Description varchar, PostedDate timestamp, VoidGLTransactionID integer)
 LANGUAGE sql STABLE AS $$
   SELECT p.PaymentID, p.ClientID, c.ClientName, p.PaymentGLAccountID, p.PaymentGLAccountID, a.AccountNumber, a.AccountName,
     a.BankAccountNumber, p.PaymentCCID, cc.CostCenterName, p.PayeeName, p.PayeeType, p.PayeeID, p.PaymentType,
@@ -342,7 +342,7 @@ LANGUAGE sql STABLE AS $$
     p.Manual, p.FromAPI, p.AcceptedAPI, p.StopPayment, p.StopPaymentBy, p.StopPaymentDate, p.StopPaymentReason,
     p.Reconciled, li.InvoiceID, li.InvoiceNumber, li.CostCenterID, li.Description, li.PostingCodeID, 0,
     0, 0, NULL::varchar, NULL::varchar, false, 0,
-    NULL::timestamp, 0, v.VendorCode, p.Memo, p.PaymentDate
+    NULL::timestamp, 0, v.VendorCode, p.Memo, p.PaymentDate, p.VoidGLTransactionID
   FROM Payments p
   LEFT JOIN Clients c ON c.ClientID = p.ClientID
   LEFT JOIN Accounts a ON a.AccountID = p.PaymentGLAccountID
@@ -1546,11 +1546,14 @@ LANGUAGE sql STABLE AS $$
   FROM LoadInvoiceLineItems($1) l
 $$;
 -- 060: "[LoadInvoiceActions]" @InvoiceID -> the actions taken on it; "[SaveInvoiceAction]" -> NewID.
-CREATE OR REPLACE FUNCTION LoadInvoiceActions(InvoiceID integer) RETURNS TABLE (ActionID integer, InvoiceID integer, StageID integer, ActionType integer,
-  DateActionTaken timestamp, ActionText varchar, Reversed boolean, ReversalID integer, GLTransactionID integer, TakenBy integer, TakenByEmployeeName text)
+-- (APAFactory.LoadFromDataRow reads ActionType as a tinyint, 0-255: a "char", whose byte is signed in PostgreSQL's casts;
+-- and DateActionTaken as text.)
+CREATE OR REPLACE FUNCTION LoadInvoiceActions(InvoiceID integer) RETURNS TABLE (ActionID integer, InvoiceID integer, StageID integer, ActionType "char",
+  DateActionTaken text, ActionText varchar, Reversed boolean, ReversalID integer, GLTransactionID integer, TakenBy integer, TakenByEmployeeName text,
+  DateCreated timestamp)
 LANGUAGE sql STABLE AS $$
-  SELECT a.ActionID, a.InvoiceID, a.StageID, a.ActionType, a.ActionTakenDate, a.ActionText, a.Reversed, a.ReversalID, a.GLTransactionID, a.TakenBy,
-    trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, ''))
+  SELECT a.ActionID, a.InvoiceID, a.StageID, (CASE WHEN a.ActionType > 127 THEN a.ActionType - 256 ELSE a.ActionType END)::"char", to_char(a.ActionTakenDate, 'MM/DD/YYYY HH24:MI:SS'), coalesce(a.ActionText, ''),
+    a.Reversed, a.ReversalID, a.GLTransactionID, coalesce(a.TakenBy, 0), trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')), a.DateCreated
   FROM InvoiceActions a LEFT JOIN Employees e ON e.EmployeeID = a.TakenBy WHERE a.InvoiceID = $1 AND NOT a.IsDeleted ORDER BY a.ActionTakenDate, a.ActionID
 $$;
 CREATE OR REPLACE FUNCTION SaveInvoiceAction(ActionID integer, InvoiceID integer, StageID integer, ActionType integer, ActionTakenDate timestamp, ActionText text,
