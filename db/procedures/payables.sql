@@ -1024,7 +1024,7 @@ $$;
 
 -- ===== The invoice viewer, the entry form's lists, check printing =====
 
--- frmInvoiceViewer: the invoices with the viewer's extra columns (status, creator, insurance hold).
+-- frmInvoiceViewer: the invoices with the viewer's extra columns (status, creator, insurance hold, what remains to pay).
 DROP VIEW IF EXISTS APInvoiceViewerRow CASCADE;
 CREATE VIEW APInvoiceViewerRow AS
   SELECT r.*, r.Amount AS InvoiceAmount, r.PaymentTypeID AS PaymentType, ''::text AS Status, ''::text AS StatusString, false AS Selected,
@@ -1032,7 +1032,9 @@ CREATE VIEW APInvoiceViewerRow AS
     CASE WHEN r.BoardApproved THEN 1 ELSE 0 END AS BoardApproval, CASE WHEN r.MgrApproved THEN 1 ELSE 0 END AS MgrApproval,
     coalesce(v.InsuranceExempt, false) AS InsuranceExempt, vi.InsuranceID, vi.ExpirationDate, coalesce(vi.HoldPaymentsOnExpiration, false) AS HoldPaymentsOnExpiration,
     (coalesce(vi.HoldPaymentsOnExpiration, false) AND vi.ExpirationDate < LOCALTIMESTAMP AND NOT coalesce(v.InsuranceExempt, false)) AS InsurancePaymentHold,
-    coalesce((SELECT sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END) FROM GeneralLedger g WHERE g.AccountID = r.PaymentGLAccountID AND NOT g.IsDeleted), 0) AS BankBalance
+    coalesce((SELECT sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END) FROM GeneralLedger g WHERE g.AccountID = r.PaymentGLAccountID AND NOT g.IsDeleted), 0) AS BankBalance,
+    NULL::varchar AS CheckPayeeName, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')) AS CreatedBy, NULL::text AS PaymentProviderStatus, NULL::timestamp AS ProviderStatusDate,
+    r.RemainingAmount AS RemainingBalance
   FROM ap_invoicerows(NULL) r
   LEFT JOIN Invoices i ON i.InvoiceID = r.InvoiceID LEFT JOIN Employees e ON e.EmployeeID = i.CreatedBy
   LEFT JOIN Vendors v ON r.PayeeType = 14 AND v.VendorID = r.PayeeID
