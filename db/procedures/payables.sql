@@ -31,7 +31,8 @@ CREATE OR REPLACE FUNCTION ap_invoicerows(InvoiceID integer) RETURNS TABLE (
   Voided boolean, VoidDate timestamp, VoidGLTransactionID integer, ChangeInvoiceID integer, Refund boolean, Recurring boolean,
   UsePrevAmounts boolean, RecInvCategoryID integer, SchFrequency integer, SchStartDate timestamp, SchEndType integer, SchEndDate timestamp,
   RecurringDescription varchar, APGLAccountID integer, RentalRemit boolean, GLTransactionID integer,
-  PaymentDate timestamp, PaymentCheckNumber varchar, PaymentAmount numeric)
+  PaymentDate timestamp, PaymentCheckNumber varchar, PaymentAmount numeric, RefNum varchar, AmountPaid numeric, RemainingAmount numeric,
+  RejectedByRefType integer)
 LANGUAGE sql STABLE AS $$
   SELECT i.InvoiceID, i.ClientID, c.ClientName, i.PayeeType, i.PayeeID, ap_payeename(i.PayeeType, i.PayeeID),
     i.InvoiceNumber, i.PONumber, i.AcctTermID, i.PaymentTypeID, i.ManualCheckNumber, i.ManualPaymentDate,
@@ -43,12 +44,14 @@ LANGUAGE sql STABLE AS $$
     i.Voided, i.VoidDate, i.VoidGLTransactionID, i.ChangeInvoiceID, i.Refund, i.Recurring,
     i.UsePrevAmounts, i.RecInvCategoryID, i.SchFrequency, i.SchStartDate, i.SchEndType, i.SchEndDate,
     i.RecurringDescription, i.APGLAccountID, i.RentalRemit, i.GLTransactionID,
-    p.PaymentDate, p.CheckNumber::varchar, p.Amount
+    p.PaymentDate, p.CheckNumber::varchar, p.Amount, i.RefNumber, coalesce(ap.Paid, 0), i.Amount - coalesce(ap.Paid, 0), NULL::integer
   FROM Invoices i
   LEFT JOIN Clients c ON c.ClientID = i.ClientID
   LEFT JOIN Employees e ON e.EmployeeID = i.RejectedBy
   LEFT JOIN LATERAL (SELECT py.PaymentDate, py.CheckNumber, py.Amount FROM LinkInvoiceToPayment l JOIN Payments py ON py.PaymentID = l.PaymentID
                      WHERE l.InvoiceID = i.InvoiceID AND NOT l.IsDeleted AND NOT py.Voided ORDER BY py.PaymentDate DESC, py.PaymentID DESC LIMIT 1) p ON true
+  LEFT JOIN LATERAL (SELECT sum(a.Amount) AS Paid FROM AppliedPaymentsAP a JOIN Payments py ON py.PaymentID = a.PaymentID
+                     WHERE a.InvoiceID = i.InvoiceID AND NOT a.IsDeleted AND NOT py.Voided AND NOT py.IsDeleted) ap ON true
   WHERE ($1 IS NULL OR i.InvoiceID = $1) AND NOT i.IsDeleted
 $$;
 
@@ -329,7 +332,7 @@ CREATE OR REPLACE FUNCTION ap_paymentrows(PaymentID integer, InvoiceID integer) 
   Manual boolean, FromAPI boolean, AcceptedAPI boolean, StopPayment boolean, StopPaymentBy integer, StopPaymentDate timestamp, StopPaymentReason varchar,
   Reconciled boolean, InvoiceID integer, InvoiceNumber varchar, ILICostCenterID integer, ILIDescription varchar, PostingCodeID integer, TAcctID integer,
   MCBClientID integer, State_ integer, ELMENIATransactionID varchar, AvidPaymentId varchar, IsAvidFinalState boolean, BatchPaymentStatus integer,
-  SubmissionDate timestamp, SubmissionDateOffset integer, VendorCode varchar, Description varchar, PostedDate timestamp)
+  SubmissionDate timestamp, SubmissionDateOffset integer, VendorCode varchar, Description varchar, PostedDate timestamp, VoidGLTransactionID integer)
 LANGUAGE sql STABLE AS $$
   SELECT p.PaymentID, p.ClientID, c.ClientName, p.PaymentGLAccountID, p.PaymentGLAccountID, a.AccountNumber, a.AccountName,
     a.BankAccountNumber, p.PaymentCCID, cc.CostCenterName, p.PayeeName, p.PayeeType, p.PayeeID, p.PaymentType,
@@ -339,7 +342,7 @@ LANGUAGE sql STABLE AS $$
     p.Manual, p.FromAPI, p.AcceptedAPI, p.StopPayment, p.StopPaymentBy, p.StopPaymentDate, p.StopPaymentReason,
     p.Reconciled, li.InvoiceID, li.InvoiceNumber, li.CostCenterID, li.Description, li.PostingCodeID, 0,
     0, 0, NULL::varchar, NULL::varchar, false, 0,
-    NULL::timestamp, 0, v.VendorCode, p.Memo, p.PaymentDate
+    NULL::timestamp, 0, v.VendorCode, p.Memo, p.PaymentDate, p.VoidGLTransactionID
   FROM Payments p
   LEFT JOIN Clients c ON c.ClientID = p.ClientID
   LEFT JOIN Accounts a ON a.AccountID = p.PaymentGLAccountID
@@ -1021,7 +1024,7 @@ $$;
 
 -- ===== The invoice viewer, the entry form's lists, check printing =====
 
--- frmInvoiceViewer: the invoices with the viewer's extra columns (status, creator, insurance hold).
+-- frmInvoiceViewer: the invoices with the viewer's extra columns (status, creator, insurance hold, what remains to pay).
 DROP VIEW IF EXISTS APInvoiceViewerRow CASCADE;
 CREATE VIEW APInvoiceViewerRow AS
   SELECT r.*, r.Amount AS InvoiceAmount, r.PaymentTypeID AS PaymentType, ''::text AS Status, ''::text AS StatusString, false AS Selected,
@@ -1029,7 +1032,9 @@ CREATE VIEW APInvoiceViewerRow AS
     CASE WHEN r.BoardApproved THEN 1 ELSE 0 END AS BoardApproval, CASE WHEN r.MgrApproved THEN 1 ELSE 0 END AS MgrApproval,
     coalesce(v.InsuranceExempt, false) AS InsuranceExempt, vi.InsuranceID, vi.ExpirationDate, coalesce(vi.HoldPaymentsOnExpiration, false) AS HoldPaymentsOnExpiration,
     (coalesce(vi.HoldPaymentsOnExpiration, false) AND vi.ExpirationDate < LOCALTIMESTAMP AND NOT coalesce(v.InsuranceExempt, false)) AS InsurancePaymentHold,
-    coalesce((SELECT sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END) FROM GeneralLedger g WHERE g.AccountID = r.PaymentGLAccountID AND NOT g.IsDeleted), 0) AS BankBalance
+    coalesce((SELECT sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END) FROM GeneralLedger g WHERE g.AccountID = r.PaymentGLAccountID AND NOT g.IsDeleted), 0) AS BankBalance,
+    NULL::varchar AS CheckPayeeName, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')) AS CreatedBy, NULL::text AS PaymentProviderStatus, NULL::timestamp AS ProviderStatusDate,
+    r.RemainingAmount AS RemainingBalance
   FROM ap_invoicerows(NULL) r
   LEFT JOIN Invoices i ON i.InvoiceID = r.InvoiceID LEFT JOIN Employees e ON e.EmployeeID = i.CreatedBy
   LEFT JOIN Vendors v ON r.PayeeType = 14 AND v.VendorID = r.PayeeID
@@ -1506,15 +1511,19 @@ BEGIN
   RETURN QUERY SELECT id_;
 END $$;
 -- 060: "[AP_LoadPaymentWorkflowDefinition]" @ClientID / "[AP_LoadPaymentWorkflowDefinitions]" -> the workflows.
-CREATE OR REPLACE FUNCTION AP_LoadPaymentWorkflowDefinition(ClientID integer) RETURNS SETOF PaymentWorkflowDefinitions
-LANGUAGE sql STABLE AS $$ SELECT w.* FROM PaymentWorkflowDefinitions w WHERE w.ClientID = $1 AND NOT w.IsDeleted ORDER BY w.WorkflowID LIMIT 1 $$;
-CREATE OR REPLACE FUNCTION AP_LoadPaymentWorkflowDefinitions() RETURNS SETOF PaymentWorkflowDefinitions
-LANGUAGE sql STABLE AS $$ SELECT w.* FROM PaymentWorkflowDefinitions w WHERE NOT w.IsDeleted ORDER BY w.ClientID $$;
+-- (APOldWorkflowDefinition(dr) reads the association's APBasis with them.)
+CREATE OR REPLACE VIEW APWorkflowRow AS
+  SELECT w.*, c.APBasis FROM PaymentWorkflowDefinitions w LEFT JOIN Clients c ON c.ClientID = w.ClientID WHERE NOT w.IsDeleted;
+CREATE OR REPLACE FUNCTION AP_LoadPaymentWorkflowDefinition(ClientID integer) RETURNS SETOF APWorkflowRow
+LANGUAGE sql STABLE AS $$ SELECT w.* FROM APWorkflowRow w WHERE w.ClientID = $1 ORDER BY w.WorkflowID LIMIT 1 $$;
+CREATE OR REPLACE FUNCTION AP_LoadPaymentWorkflowDefinitions() RETURNS SETOF APWorkflowRow
+LANGUAGE sql STABLE AS $$ SELECT w.* FROM APWorkflowRow w ORDER BY w.ClientID $$;
 -- 060: "[AP_LoadBoardAdvancedOptions]" @ClientID / "[AP_LoadAllBoardAdvancedOptions]" -> board approval counts.
-CREATE OR REPLACE FUNCTION AP_LoadBoardAdvancedOptions(ClientID integer) RETURNS TABLE (ClientID integer, BoardApprovedNum integer, AllowBoardApprovedOverride boolean)
-LANGUAGE sql STABLE AS $$ SELECT w.ClientID, w.BoardApprovedNum, w.AllowBoardApprovedOverride FROM PaymentWorkflowDefinitions w WHERE w.ClientID = $1 AND NOT w.IsDeleted $$;
-CREATE OR REPLACE FUNCTION AP_LoadAllBoardAdvancedOptions() RETURNS TABLE (ClientID integer, BoardApprovedNum integer, AllowBoardApprovedOverride boolean)
-LANGUAGE sql STABLE AS $$ SELECT w.ClientID, w.BoardApprovedNum, w.AllowBoardApprovedOverride FROM PaymentWorkflowDefinitions w WHERE NOT w.IsDeleted $$;
+-- (APOldBoardAdvancedOptions(dr): ID, ClientID, Threshold, AllAccounts, SelectedAccounts.)
+CREATE OR REPLACE FUNCTION AP_LoadBoardAdvancedOptions(ClientID integer) RETURNS SETOF BoardAdvancedOptions
+LANGUAGE sql STABLE AS $$ SELECT b.* FROM BoardAdvancedOptions b WHERE b.ClientID = $1 ORDER BY b.ID $$;
+CREATE OR REPLACE FUNCTION AP_LoadAllBoardAdvancedOptions() RETURNS SETOF BoardAdvancedOptions
+LANGUAGE sql STABLE AS $$ SELECT b.* FROM BoardAdvancedOptions b ORDER BY b.ClientID, b.ID $$;
 
 -- 060: "[LoadInvoiceByInvoiceID]" @InvoiceID; "[APTEST_LoadInvoices]" -> invoices.
 CREATE OR REPLACE FUNCTION LoadInvoiceByInvoiceID(InvoiceID integer) RETURNS SETOF APInvoiceRow
@@ -1530,14 +1539,23 @@ CREATE OR REPLACE FUNCTION GetLineItemsByInvoiceID(InvoiceID integer) RETURNS TA
   ExpenseGLAccountID integer, ExpenseAccount text, Amount numeric, CostCenterID integer, CostCenterName varchar, Quantity numeric,
   UnitOfMeasure varchar, UnitPrice numeric, Is1099Item boolean, Adjustment numeric, WorkOrderNumber varchar, PostingDate timestamp,
   VendorCredit boolean, ManualVendorCredit boolean, AmountApplied numeric, RemainingBalance numeric, RecNextAmount numeric,
-  ROUnitAccountID integer, UnitID integer, PostingCodeID integer, GLTransactionID integer)
-LANGUAGE sql STABLE AS $$ SELECT * FROM LoadInvoiceLineItems($1) $$;
--- 060: "[LoadInvoiceActions]" @InvoiceID -> the actions taken on it; "[SaveInvoiceAction]" -> NewID.
-CREATE OR REPLACE FUNCTION LoadInvoiceActions(InvoiceID integer) RETURNS TABLE (ActionID integer, InvoiceID integer, StageID integer, ActionType integer,
-  DateActionTaken timestamp, ActionText varchar, Reversed boolean, ReversalID integer, GLTransactionID integer, TakenBy integer, TakenByEmployeeName text)
+  ROUnitAccountID integer, UnitID integer, PostingCodeID integer, GLTransactionID integer, ROUnitID integer)
 LANGUAGE sql STABLE AS $$
-  SELECT a.ActionID, a.InvoiceID, a.StageID, a.ActionType, a.ActionTakenDate, a.ActionText, a.Reversed, a.ReversalID, a.GLTransactionID, a.TakenBy,
-    trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, ''))
+  SELECT l.LineItemID, l.InvoiceID, l.InvoiceNumber, l.VendorCodeID, l.VendorCode, l.Description, coalesce(l.LongDescription, ''),
+    l.ExpenseGLAccountID, l.ExpenseAccount, l.Amount, l.CostCenterID, l.CostCenterName, l.Quantity,
+    coalesce(l.UnitOfMeasure, ''), l.UnitPrice, l.Is1099Item, l.Adjustment, coalesce(l.WorkOrderNumber, ''), l.PostingDate,
+    l.VendorCredit, l.ManualVendorCredit, l.AmountApplied, l.RemainingBalance, l.RecNextAmount, l.ROUnitAccountID, l.UnitID, l.PostingCodeID, l.GLTransactionID, l.UnitID
+  FROM LoadInvoiceLineItems($1) l
+$$;
+-- 060: "[LoadInvoiceActions]" @InvoiceID -> the actions taken on it; "[SaveInvoiceAction]" -> NewID.
+-- (APAFactory.LoadFromDataRow reads ActionType as a tinyint, 0-255: a "char", whose byte is signed in PostgreSQL's casts;
+-- and DateActionTaken as text.)
+CREATE OR REPLACE FUNCTION LoadInvoiceActions(InvoiceID integer) RETURNS TABLE (ActionID integer, InvoiceID integer, StageID integer, ActionType "char",
+  DateActionTaken text, ActionText varchar, Reversed boolean, ReversalID integer, GLTransactionID integer, TakenBy integer, TakenByEmployeeName text,
+  DateCreated timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT a.ActionID, a.InvoiceID, a.StageID, (CASE WHEN a.ActionType > 127 THEN a.ActionType - 256 ELSE a.ActionType END)::"char", to_char(a.ActionTakenDate, 'MM/DD/YYYY HH24:MI:SS'), coalesce(a.ActionText, ''),
+    a.Reversed, a.ReversalID, a.GLTransactionID, coalesce(a.TakenBy, 0), trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')), a.DateCreated
   FROM InvoiceActions a LEFT JOIN Employees e ON e.EmployeeID = a.TakenBy WHERE a.InvoiceID = $1 AND NOT a.IsDeleted ORDER BY a.ActionTakenDate, a.ActionID
 $$;
 CREATE OR REPLACE FUNCTION SaveInvoiceAction(ActionID integer, InvoiceID integer, StageID integer, ActionType integer, ActionTakenDate timestamp, ActionText text,
@@ -1604,18 +1622,43 @@ BEGIN
 END $$;
 
 -- 060 lookups of the invoice entry of the new AP process.
-CREATE OR REPLACE FUNCTION LoadClientsforInvoice(UserID integer) RETURNS SETOF Clients
-LANGUAGE sql STABLE AS $$ SELECT c.* FROM Clients c ORDER BY c.ClientName $$;
-CREATE OR REPLACE FUNCTION LoadClientforInvoice(ClientID integer) RETURNS SETOF Clients
-LANGUAGE sql STABLE AS $$ SELECT c.* FROM Clients c WHERE c.ClientID = $1 $$;
+-- APClientDisplay(dr): the association's AP values; ForceCostCenters is its CostCenters setting.
+CREATE OR REPLACE FUNCTION ap_invoiceclients(ClientID integer) RETURNS TABLE (ClientID integer, ClientName varchar, ClientCode varchar, MainModule integer,
+  APBasis integer, APGLAccountID integer, EnableCentralDisbursing boolean, ForceCostCenters boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ClientID, c.ClientName, c.ClientCode, c.MainModule, c.APBasis, c.APGLAccountID, c.EnableCentralDisbursing, c.CostCenters
+  FROM Clients c WHERE $1 IS NULL OR c.ClientID = $1 ORDER BY c.ClientName
+$$;
+-- 060 LoadAPInvoiceClients / LoadAPInvoiceClient: the associations ("Clients") and the vendors assigned to them ("Clients1":
+-- ClientID, VendorID), two result sets handed over as cursors.
+CREATE OR REPLACE FUNCTION ap_invoiceclientcursors(ClientID integer, Prefix text) RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+BEGIN
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = $2 || '_c') THEN EXECUTE 'CLOSE ' || $2 || '_c'; END IF;
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = $2 || '_v') THEN EXECUTE 'CLOSE ' || $2 || '_v'; END IF;
+  EXECUTE format('DECLARE %s_c CURSOR WITH HOLD FOR SELECT * FROM ap_invoiceclients(%s)', $2, coalesce($1::text, 'NULL'));
+  EXECUTE format('DECLARE %s_v CURSOR WITH HOLD FOR SELECT a.RefID AS ClientID, a.VendorID FROM VendorAssignments a
+    WHERE a.RefType = 1 AND NOT coalesce(a.DoNotAllow, false) AND (%s IS NULL OR a.RefID = %s) ORDER BY a.RefID, a.VendorID',
+    $2, coalesce($1::text, 'NULL'), coalesce($1::text, 'NULL'));
+  RETURN NEXT $2 || '_c';
+  RETURN NEXT $2 || '_v';
+END $$;
+CREATE OR REPLACE FUNCTION LoadClientsforInvoice(UserID integer) RETURNS SETOF refcursor
+LANGUAGE sql AS $$ SELECT ap_invoiceclientcursors(NULL, 'loadclientsforinvoice') $$;
+CREATE OR REPLACE FUNCTION LoadClientforInvoice(ClientID integer) RETURNS SETOF refcursor
+LANGUAGE sql AS $$ SELECT ap_invoiceclientcursors($1, 'loadclientforinvoice') $$;
 CREATE OR REPLACE FUNCTION LoadAssignedClientsShortNew(UserID integer) RETURNS TABLE (ClientID integer, ClientName varchar, ClientCode varchar)
 LANGUAGE sql STABLE AS $$ SELECT c.ClientID, c.ClientName, c.ClientCode FROM Clients c ORDER BY c.ClientName $$;
 CREATE OR REPLACE FUNCTION LoadLineItemGLAccountsforInvoice(UserID integer) RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar,
-  AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer)
-LANGUAGE sql STABLE AS $$ SELECT g.* FROM Clients c, LATERAL ap_glaccounts(c.ClientID, 0) g $$;
+  AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer, IsExpense boolean, Description text)
+LANGUAGE sql STABLE AS $$ SELECT g.*, g.AccountTypeID = 5, g.DisplayName FROM Clients c, LATERAL ap_glaccounts(c.ClientID, 0) g $$;
 CREATE OR REPLACE FUNCTION APLoadInvoicePaymentGLAccounts() RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar,
-  AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer)
-LANGUAGE sql STABLE AS $$ SELECT g.* FROM Clients c, LATERAL ap_glaccounts(c.ClientID, 3) g $$;
+  AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer, IsExpense boolean, Description text,
+  UseAdvancedIntegration integer)
+LANGUAGE sql STABLE AS $$
+  SELECT g.AccountID, g.ClientID, g.AccountNumber, g.AccountName, g.DisplayName, g.AccountTypeID, g.Budgeted, g.IsBankLink, coalesce(g.BankID, 0),
+    g.AccountTypeID = 5, g.DisplayName, coalesce(b.UseAdvancedIntegration, 0)
+  FROM Clients c, LATERAL ap_glaccounts(c.ClientID, 3) g LEFT JOIN Banks b ON b.BankID = g.BankID
+$$;
 CREATE OR REPLACE FUNCTION APLoadClientAccounts(ClientID integer) RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar,
   AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer)
 LANGUAGE sql STABLE AS $$ SELECT * FROM ap_glaccounts($1, 0) $$;
@@ -1623,15 +1666,28 @@ CREATE OR REPLACE FUNCTION LoadCostCentersforInvoice(UserID integer) RETURNS TAB
 LANGUAGE sql STABLE AS $$ SELECT cc.CostCenterID, cc.ClientID, cc.CostCenterNumber, cc.CostCenterName FROM CostCenters cc WHERE NOT cc.IsDeleted ORDER BY cc.ClientID, cc.CostCenterNumber $$;
 CREATE OR REPLACE FUNCTION LoadPaymentTermsforInvoice() RETURNS TABLE (AcctTermID integer, AcctTerm varchar, Days integer, IsDefault boolean)
 LANGUAGE sql STABLE AS $$ SELECT * FROM LoadAcctTerms() $$;
-CREATE OR REPLACE FUNCTION LoadPayeesforInvoice(IncludeVendorAddress boolean, UserID integer) RETURNS TABLE (PayeeID integer, PayeeType integer, PayeeName varchar, PayeeCode varchar)
+-- APPayee(dr) / APPayee(dr, true): a payee with its code, association, accepted payment types, 1099 flag and address.
+CREATE OR REPLACE FUNCTION ap_invoicepayees(PayeeID integer, PayeeType integer) RETURNS TABLE (PayeeID integer, PayeeType integer, PayeeName varchar,
+  PayeeCode varchar, ClientID integer, PaymentTypesAccepted integer, Requires1099 integer, InsuranceStatus integer, Address1 varchar, Address2 varchar,
+  City varchar, State varchar, Zip varchar, Country varchar, UnitNumber varchar)
 LANGUAGE sql STABLE AS $$
-  SELECT v.VendorID, 14, v.CompanyName, v.VendorCode FROM Vendors v WHERE NOT v.IsDeleted
-  UNION ALL SELECT o.PayeeID, 402, o.PayeeName, NULL FROM OtherPayees o WHERE NOT o.IsDeleted ORDER BY 3
+  SELECT v.VendorID, 14, v.CompanyName, coalesce(v.VendorCode, ''), 0, coalesce(v.PaymentTypesAccepted, 0), CASE WHEN v.Requires1099 THEN 1 ELSE 0 END, 0,
+    v.Address1, v.Address2, v.City, v.State, v.Zip, v.Country, NULL::varchar
+  FROM Vendors v WHERE NOT v.IsDeleted AND coalesce($2, 14) = 14 AND ($1 IS NULL OR v.VendorID = $1)
+  UNION ALL
+  SELECT o.PayeeID, 402, o.PayeeName, '', coalesce(o.ClientID, 0), 0, CASE WHEN o.Is1099 THEN 1 ELSE 0 END, 0,
+    o.Address1, o.Address2, o.City, o.State, o.Zip, o.Country, NULL
+  FROM OtherPayees o WHERE NOT o.IsDeleted AND coalesce($2, 402) = 402 AND ($1 IS NULL OR o.PayeeID = $1)
+  UNION ALL
+  SELECT $1, 13, a.PayeeName, '', 0, 0, 0, 0, a.Address1, a.Address2, a.City, a.State, a.Zip, a.Country, a.UnitNumber
+  FROM GetPayeeAddress(13, $1) a WHERE $2 = 13
+  ORDER BY 3
 $$;
-CREATE OR REPLACE FUNCTION LoadPayeeforInvoice(PayeeID integer, PayeeType integer) RETURNS TABLE (PayeeName varchar, Address1 varchar, Address2 varchar,
-  City varchar, State varchar, Zip varchar, Country varchar, UnitNumber varchar, RemitAddress1 varchar, RemitAddress2 varchar, RemitCity varchar,
-  RemitState varchar, RemitZip varchar, RemitCountry varchar)
-LANGUAGE sql STABLE AS $$ SELECT * FROM GetPayeeAddress($2, $1) $$;
+CREATE OR REPLACE VIEW ap_invoicepayees_row AS SELECT * FROM ap_invoicepayees(NULL, NULL) WHERE false;
+CREATE OR REPLACE FUNCTION LoadPayeesforInvoice(IncludeVendorAddress boolean, UserID integer) RETURNS SETOF ap_invoicepayees_row
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_invoicepayees(NULL, NULL) $$;
+CREATE OR REPLACE FUNCTION LoadPayeeforInvoice(PayeeID integer, PayeeType integer) RETURNS SETOF ap_invoicepayees_row
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_invoicepayees($1, $2) $$;
 CREATE OR REPLACE FUNCTION LoadAcceptedPaymentTypesforInvoice() RETURNS TABLE (VendorID integer, Bitmask integer)
 LANGUAGE sql STABLE AS $$ SELECT v.VendorID, v.PaymentTypesAccepted FROM Vendors v WHERE NOT v.IsDeleted $$;
 CREATE OR REPLACE FUNCTION AP_GetLastPaymentInfoForClient(ClientID integer) RETURNS TABLE (ClientID integer, AccountID integer, CCID integer)
@@ -1760,3 +1816,64 @@ BEGIN
   END IF;
   RETURN QUERY SELECT id_;
 END $$;
+
+-- ===== Payment save with its items as a table input =====
+
+-- 060 SaveFunctionsData.SavePayment, LoadFunctionsData.LoadValidationErrorCodes: "[LoadPaymentValidationErrors]"
+-- with the payment's items (@in_PaymentItems: LineItemID, Amount; a vendor credit's amount negative), @in_PaymentDate,
+-- @in_Override, @in_PaymentType, @in_UserID -> "results": one row (ErrorCode, ErrorText, AllowOverride) for each
+-- check of ValidationErrorCode the items fail; a closed AP period (PAY113) alone may be overridden.
+CREATE OR REPLACE FUNCTION LoadPaymentValidationErrors(in_PaymentItems jsonb, in_PaymentDate timestamp, in_Override boolean,
+  in_PaymentType integer, in_UserID integer) RETURNS TABLE (ErrorCode varchar, ErrorText varchar, AllowOverride boolean)
+LANGUAGE sql STABLE AS $$
+  WITH items AS (
+    SELECT x.lineitemid, coalesce(x.amount, 0) AS amount FROM jsonb_to_recordset(coalesce($1, '[]'::jsonb)) AS x(lineitemid integer, amount numeric)),
+  lines AS (
+    SELECT it.amount, l.Amount AS LineAmount, i.InvoiceID, i.ClientID, i.InvoiceDate, coalesce(i.Voided, false) AS Voided,
+      (SELECT coalesce(sum(ap.Amount), 0) FROM AppliedPaymentsAP ap JOIN Payments p ON p.PaymentID = ap.PaymentID
+       WHERE ap.LineItemID = l.LineItemID AND NOT ap.IsDeleted AND NOT p.Voided AND NOT p.IsDeleted) AS Applied
+    FROM items it
+    LEFT JOIN InvoiceLineItems l ON l.LineItemID = it.lineitemid AND NOT coalesce(l.IsDeleted, false)
+    LEFT JOIN Invoices i ON i.InvoiceID = l.InvoiceID AND NOT coalesce(i.IsDeleted, false))
+  SELECT 'PAY119'::varchar, NULL::varchar, false WHERE NOT EXISTS (SELECT 1 FROM items)
+  UNION ALL SELECT 'PAY120', NULL, false WHERE $2 IS NULL
+  UNION ALL SELECT 'PAY101', NULL, false WHERE EXISTS (SELECT 1 FROM lines WHERE InvoiceID IS NULL)
+  UNION ALL SELECT 'PAY103', NULL, false WHERE EXISTS (SELECT 1 FROM lines WHERE amount = 0)
+  UNION ALL SELECT 'PAY106', NULL, false WHERE (SELECT sum(amount) FROM items) < 0 AND coalesce($4, 0) <> -4
+  UNION ALL SELECT 'PAY107', NULL, false WHERE EXISTS (SELECT 1 FROM lines WHERE Voided)
+  UNION ALL SELECT 'PAY104', NULL, false WHERE EXISTS (SELECT 1 FROM lines WHERE InvoiceID IS NOT NULL AND abs(amount) > abs(LineAmount - Applied))
+  UNION ALL SELECT 'PAY109', NULL, false WHERE EXISTS (SELECT 1 FROM lines WHERE $2::date < InvoiceDate::date)
+  UNION ALL SELECT 'PAY113', NULL, true
+  WHERE EXISTS (SELECT 1 FROM lines n JOIN ClientClosings c ON c.ClientID = n.ClientID AND c.ClosingType = 1 AND NOT c.IsDeleted
+                WHERE $2::date <= c.ClosingDate::date)
+$$;
+
+-- 060 SaveFunctionsData.SavePayment: "[AP_SavePayment]" with the payment's items (@in_PaymentItems, as above), then
+-- SavePayment's values, @in_VoidGLTransactionID and @in_Override -> NewID. A new payment whose items fail a check
+-- (unless all of them may be overridden and @in_Override is set) is not saved: the error says PAY999, and the caller
+-- then reads the checks from LoadPaymentValidationErrors.
+CREATE OR REPLACE FUNCTION AP_SavePayment(in_PaymentItems jsonb, PaymentID integer, ClientID integer, PaymentGLAccountID integer, PaymentCCID integer,
+  PayeeName text, PayeeType integer, PayeeID integer, PaymentType integer, CheckNumber bigint, Amount numeric, PaymentDate timestamp, Memo text,
+  PayeeAddress text, Printed boolean, GLTransactionID integer, APBasis integer, Voided boolean, BatchID integer, Manual boolean,
+  FromAPI boolean, ManualCheckNumSeries integer, UserID integer, in_VoidGLTransactionID integer, in_Override boolean)
+RETURNS TABLE (NewID integer) LANGUAGE plpgsql AS $$
+DECLARE id_ integer;
+BEGIN
+  IF coalesce($2, 0) <= 0 AND EXISTS (SELECT 1 FROM LoadPaymentValidationErrors($1, $12, $25, $9, $23) e
+                                      WHERE NOT e.AllowOverride OR NOT coalesce($25, false)) THEN
+    RAISE EXCEPTION 'PAY999: the payment failed its validation.';
+  END IF;
+  SELECT s.NewID INTO id_ FROM SavePayment($2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, $14, $15, $16, $17, $18, $19, $20, $21, $22, $23) s;
+  UPDATE Payments p SET VoidGLTransactionID = coalesce($24, 0),
+    VoidDate = CASE WHEN coalesce($18, false) THEN coalesce(p.VoidDate, LOCALTIMESTAMP) END
+  WHERE p.PaymentID = id_;
+  RETURN QUERY SELECT id_;
+END $$;
+
+-- 060 LoadFunctionsData.GetNextCheckNumber (APInvoiceEntry.PostPayment): "SELECT dbo.GetNextCheckNum(<ClientID>, <AccountID>)" -> the
+-- next number of the bank account's checks (as SavePayment numbers them); with no account, of the association's.
+CREATE OR REPLACE FUNCTION GetNextCheckNum(ClientID integer, AccountID integer) RETURNS bigint
+LANGUAGE sql STABLE AS $$
+  SELECT greatest(coalesce(max(ap_checknum(p.CheckNumber::text)) + 1, 0), coalesce((SELECT a.StartingCheckNumber FROM Accounts a WHERE a.AccountID = $2), 1), 1)
+  FROM Payments p WHERE NOT p.IsDeleted AND CASE WHEN coalesce($2, 0) > 0 THEN p.PaymentGLAccountID = $2 ELSE p.ClientID = $1 END
+$$;
