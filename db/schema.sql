@@ -5739,3 +5739,61 @@ CREATE TABLE IF NOT EXISTS DefaultTemplates (
   IsDeleted boolean NOT NULL DEFAULT false,
   ModifiedBy integer
 );
+
+-- AP automation: what the outside payment providers' integration writes on the data server (not here) about the payments
+-- the program sends them (Payments rows of PaymentType -9 Veltalix, -10 Avid): the providers' batches and their status
+-- history, the payments each batch holds (the provider's ID, status and method for the Payments row) and their status
+-- history, the child payments Avid splits a payment into, and each provider's statuses with their chart colours.
+CREATE TABLE IF NOT EXISTS APAutomationBatches (
+  BatchID serial PRIMARY KEY,
+  PaymentType integer NOT NULL DEFAULT 0,
+  ClientID integer NOT NULL DEFAULT 0,
+  ProviderBatchID varchar(100),
+  BatchStatus varchar(50),
+  RelatedBatchID integer NOT NULL DEFAULT 0,
+  Notes text,
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP,
+  LastModified timestamp
+);
+CREATE TABLE IF NOT EXISTS APAutomationBatchHistory (
+  BatchHistoryID serial PRIMARY KEY,
+  BatchID integer NOT NULL DEFAULT 0,
+  BatchStatus varchar(50),
+  Notes text,
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP
+);
+CREATE TABLE IF NOT EXISTS APAutomationBatchPayments (
+  BatchPaymentID serial PRIMARY KEY,
+  BatchID integer NOT NULL DEFAULT 0,
+  PaymentID integer NOT NULL DEFAULT 0,
+  ProviderPaymentID integer NOT NULL DEFAULT 0,
+  PaymentStatus varchar(50),
+  PaymentMethod varchar(50),
+  SubmissionDate timestamp,
+  Notes text,
+  LastModified timestamp
+);
+CREATE TABLE IF NOT EXISTS APAutomationPaymentHistory (
+  PaymentHistoryID serial PRIMARY KEY,
+  BatchPaymentID integer NOT NULL DEFAULT 0,
+  PaymentStatus varchar(50),
+  Notes text,
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP
+);
+CREATE TABLE IF NOT EXISTS APAutomationChildPayments (
+  ChildPaymentID serial PRIMARY KEY,
+  BatchPaymentID integer NOT NULL DEFAULT 0,
+  AvidChildPaymentID integer NOT NULL DEFAULT 0,
+  AvidChildPaymentStatus varchar(50),
+  AvidChildPaymentMethod varchar(50),
+  AvidChildPaymentAmount numeric(19,4) NOT NULL DEFAULT 0,
+  Notes text,
+  PaymentEventBody text,
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP
+);
+CREATE TABLE IF NOT EXISTS APAutomationStatuses (
+  StatusID serial PRIMARY KEY,
+  PaymentType integer NOT NULL DEFAULT 0,
+  StatusName varchar(50),
+  StatusColor varchar(20)
+);

@@ -1877,3 +1877,141 @@ LANGUAGE sql STABLE AS $$
   SELECT greatest(coalesce(max(ap_checknum(p.CheckNumber::text)) + 1, 0), coalesce((SELECT a.StartingCheckNumber FROM Accounts a WHERE a.AccountID = $2), 1), 1)
   FROM Payments p WHERE NOT p.IsDeleted AND CASE WHEN coalesce($2, 0) > 0 THEN p.PaymentGLAccountID = $2 ELSE p.ClientID = $1 END
 $$;
+
+-- AP automation
+-- frmAPAutomation (005) and its detail forms (015 frmAPAutomationBatchDetails, frmAPAutomationPaymentDetails): the payments
+-- the program sent through an outside payment provider (Payments.PaymentType -9 Veltalix, -10 Avid), the provider's batches
+-- holding them and their histories (tables APAutomation*, written by the providers' integration). The ID lists come as
+-- table inputs (@BatchIDs; @PaymentsIDs, @BatchesIDs). Dates filter whole days, either may be null.
+
+-- A provider's batches created within StartDate..EndDate, with their payments' count and total.
+CREATE OR REPLACE FUNCTION ap_automationbatches(PaymentType integer, StartDate timestamp, EndDate timestamp)
+RETURNS TABLE (BatchId integer, ClientName varchar, AvidBatchId varchar, BatchStatus varchar, RelatedBatchId integer, DateCreated timestamp,
+  LastModified timestamp, TotalPayments integer, TotalAmount numeric, Notes text)
+LANGUAGE sql STABLE AS $$
+  SELECT b.BatchID, c.ClientName, b.ProviderBatchID, b.BatchStatus, b.RelatedBatchID, b.DateCreated, b.LastModified,
+    (SELECT count(*)::integer FROM APAutomationBatchPayments bp WHERE bp.BatchID = b.BatchID),
+    (SELECT coalesce(sum(p.Amount), 0) FROM APAutomationBatchPayments bp JOIN Payments p ON p.PaymentID = bp.PaymentID WHERE bp.BatchID = b.BatchID),
+    b.Notes
+  FROM APAutomationBatches b LEFT JOIN Clients c ON c.ClientID = b.ClientID
+  WHERE b.PaymentType = $1 AND ($2 IS NULL OR b.DateCreated >= $2::date) AND ($3 IS NULL OR b.DateCreated < $3::date + 1)
+  ORDER BY b.DateCreated DESC, b.BatchID DESC
+$$;
+CREATE OR REPLACE VIEW APAutomationBatchRow AS SELECT * FROM ap_automationbatches(0, NULL, NULL) WHERE false;
+
+-- A provider's payments, each in the batch that holds it (one no batch holds yet: batch 0, status PENDING), of one batch
+-- or all, submitted (not yet: paid) within StartDate..EndDate.
+CREATE OR REPLACE FUNCTION ap_automationpayments(PaymentType integer, BatchId integer, StartDate timestamp, EndDate timestamp)
+RETURNS TABLE (PaymentId integer, BatchId integer, ClientName varchar, Type varchar, PaymentType varchar, AvidPaymentId integer, AvidBatchId varchar,
+  PayeeName varchar, PaymentStatus varchar, Amount numeric, InvoiceNumbers text, CheckNumber varchar, SubmissionDate timestamp,
+  LastModified timestamp, Notes text)
+LANGUAGE sql STABLE AS $$
+  SELECT p.PaymentID, coalesce(b.BatchID, 0), c.ClientName, bp.PaymentMethod, bp.PaymentMethod, bp.ProviderPaymentID, b.ProviderBatchID,
+    p.PayeeName, coalesce(bp.PaymentStatus, 'PENDING'), p.Amount,
+    (SELECT string_agg(i.InvoiceNumber, ', ' ORDER BY i.InvoiceNumber) FROM LinkInvoiceToPayment k JOIN Invoices i ON i.InvoiceID = k.InvoiceID
+     WHERE k.PaymentID = p.PaymentID AND NOT k.IsDeleted),
+    p.CheckNumber, bp.SubmissionDate, coalesce(bp.LastModified, p.LastModified), bp.Notes
+  FROM Payments p
+  LEFT JOIN APAutomationBatchPayments bp ON bp.PaymentID = p.PaymentID
+  LEFT JOIN APAutomationBatches b ON b.BatchID = bp.BatchID
+  LEFT JOIN Clients c ON c.ClientID = p.ClientID
+  WHERE p.PaymentType = $1 AND NOT p.IsDeleted AND ($2 IS NULL OR b.BatchID = $2)
+    AND ($3 IS NULL OR coalesce(bp.SubmissionDate, p.PaymentDate) >= $3::date) AND ($4 IS NULL OR coalesce(bp.SubmissionDate, p.PaymentDate) < $4::date + 1)
+  ORDER BY p.PaymentID, b.BatchID
+$$;
+CREATE OR REPLACE VIEW APAutomationPaymentRow AS SELECT * FROM ap_automationpayments(0, NULL, NULL, NULL) WHERE false;
+
+-- The status chart: each status of the list with its count and the provider's colour for it (grey where it names none).
+CREATE OR REPLACE FUNCTION ap_automationstatuschart(PaymentType integer, Statuses varchar[])
+RETURNS TABLE (StatusName varchar, StatusCount integer, StatusColor varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT x.s, count(*)::integer,
+    coalesce((SELECT s.StatusColor FROM APAutomationStatuses s WHERE s.PaymentType = $1 AND s.StatusName = x.s ORDER BY s.StatusID LIMIT 1), '#808080')
+  FROM unnest($2) x(s) GROUP BY x.s ORDER BY x.s
+$$;
+
+-- @StartDate, @EndDate -> the batches ("VeltalixBatch", "AvidBatch") and their status chart ("StatusInfo").
+CREATE OR REPLACE FUNCTION AP_GetVeltalixBatches_APAutomation(StartDate timestamp, EndDate timestamp) RETURNS SETOF APAutomationBatchRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_automationbatches(-9, $1, $2) $$;
+CREATE OR REPLACE FUNCTION AP_GetAvidBatches_APAutomation(StartDate timestamp, EndDate timestamp) RETURNS SETOF APAutomationBatchRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_automationbatches(-10, $1, $2) $$;
+CREATE OR REPLACE FUNCTION AP_GetVeltalixBatchesStatusChartInfo_APAutomation(StartDate timestamp, EndDate timestamp)
+RETURNS TABLE (StatusName varchar, StatusCount integer, StatusColor varchar)
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_automationstatuschart(-9, ARRAY(SELECT b.BatchStatus FROM ap_automationbatches(-9, $1, $2) b)) $$;
+CREATE OR REPLACE FUNCTION AP_GetAvidBatchesStatusChartInfo_APAutomation(StartDate timestamp, EndDate timestamp)
+RETURNS TABLE (StatusName varchar, StatusCount integer, StatusColor varchar)
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_automationstatuschart(-10, ARRAY(SELECT b.BatchStatus FROM ap_automationbatches(-10, $1, $2) b)) $$;
+
+-- @BatchIDs -> the Veltalix batches' status history ("VeltalixBatchHistory").
+CREATE OR REPLACE FUNCTION AP_GetVeltalixBatchesHistory_APAutomation(BatchIDs integer[])
+RETURNS TABLE (BatchHistoryId integer, BatchId integer, BatchStatus varchar, DateCreated timestamp, Notes text)
+LANGUAGE sql STABLE AS $$
+  SELECT h.BatchHistoryID, h.BatchID, h.BatchStatus, h.DateCreated, h.Notes FROM APAutomationBatchHistory h
+  WHERE h.BatchID = ANY($1) ORDER BY h.BatchID, h.DateCreated, h.BatchHistoryID
+$$;
+
+-- @BatchId (null: all), @StartDate, @EndDate -> the payments ("VeltalixBatchPayments", "AvidBatchPayments") and their
+-- status chart ("StatusInfo").
+CREATE OR REPLACE FUNCTION AP_GetVeltalixPayments_APAutomation(BatchId integer, StartDate timestamp, EndDate timestamp) RETURNS SETOF APAutomationPaymentRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_automationpayments(-9, $1, $2, $3) $$;
+CREATE OR REPLACE FUNCTION AP_GetAvidPayments_APAutomation(BatchId integer, StartDate timestamp, EndDate timestamp) RETURNS SETOF APAutomationPaymentRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_automationpayments(-10, $1, $2, $3) $$;
+CREATE OR REPLACE FUNCTION AP_GetVeltalixPaymentsStatusChartInfo_APAutomation(BatchId integer, StartDate timestamp, EndDate timestamp)
+RETURNS TABLE (StatusName varchar, StatusCount integer, StatusColor varchar)
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_automationstatuschart(-9, ARRAY(SELECT p.PaymentStatus FROM ap_automationpayments(-9, $1, $2, $3) p)) $$;
+CREATE OR REPLACE FUNCTION AP_GetAvidPaymentsStatusChartInfo_APAutomation(BatchId integer, StartDate timestamp, EndDate timestamp)
+RETURNS TABLE (StatusName varchar, StatusCount integer, StatusColor varchar)
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_automationstatuschart(-10, ARRAY(SELECT p.PaymentStatus FROM ap_automationpayments(-10, $1, $2, $3) p)) $$;
+
+-- @PaymentId -> the payment as its latest batch holds it ("VeltalixPayment", "AvidPayment"); none while no batch holds it
+-- (the caller then says it is not submitted).
+CREATE OR REPLACE FUNCTION AP_GetVeltalixPaymentById_APAutomation(PaymentId integer) RETURNS SETOF APAutomationPaymentRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_automationpayments(-9, NULL, NULL, NULL) p WHERE p.PaymentId = $1 AND p.BatchId > 0 ORDER BY p.BatchId DESC LIMIT 1 $$;
+CREATE OR REPLACE FUNCTION AP_GetAvidPaymentById_APAutomation(PaymentId integer) RETURNS SETOF APAutomationPaymentRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_automationpayments(-10, NULL, NULL, NULL) p WHERE p.PaymentId = $1 AND p.BatchId > 0 ORDER BY p.BatchId DESC LIMIT 1 $$;
+
+-- @PaymentsIDs, @BatchesIDs -> the payments' status history in those batches ("VeltalixBatchPaymentsHistory",
+-- "AvidBatchPaymentsHistory").
+CREATE OR REPLACE FUNCTION AP_GetVeltalixPaymentsHistory_APAutomation(PaymentsIDs integer[], BatchesIDs integer[])
+RETURNS TABLE (PaymentHistoryId integer, PaymentId integer, BatchId integer, VeltalixPaymentId integer, PaymentStatus varchar, DateCreated timestamp, Notes text)
+LANGUAGE sql STABLE AS $$
+  SELECT h.PaymentHistoryID, bp.PaymentID, bp.BatchID, bp.ProviderPaymentID, h.PaymentStatus, h.DateCreated, h.Notes
+  FROM APAutomationPaymentHistory h JOIN APAutomationBatchPayments bp ON bp.BatchPaymentID = h.BatchPaymentID
+  WHERE bp.PaymentID = ANY($1) AND bp.BatchID = ANY($2) ORDER BY bp.PaymentID, h.DateCreated, h.PaymentHistoryID
+$$;
+CREATE OR REPLACE FUNCTION AP_GetAvidPaymentsHistory_APAutomation(PaymentsIDs integer[], BatchesIDs integer[])
+RETURNS TABLE (PaymentHistoryId integer, PaymentId integer, BatchId integer, AvidPaymentId integer, PaymentStatus varchar, DateCreated timestamp, Notes text)
+LANGUAGE sql STABLE AS $$
+  SELECT h.PaymentHistoryID, bp.PaymentID, bp.BatchID, bp.ProviderPaymentID, h.PaymentStatus, h.DateCreated, h.Notes
+  FROM APAutomationPaymentHistory h JOIN APAutomationBatchPayments bp ON bp.BatchPaymentID = h.BatchPaymentID
+  WHERE bp.PaymentID = ANY($1) AND bp.BatchID = ANY($2) ORDER BY bp.PaymentID, h.DateCreated, h.PaymentHistoryID
+$$;
+
+-- @PaymentsIDs, @BatchesIDs -> the invoices each payment pays, with what it pays on each, once for each of those batches
+-- holding it (batch 0 while none does) ("Invoices").
+CREATE OR REPLACE FUNCTION AP_GetVeltalixPaymentsInvoices_APAutomation(PaymentsIDs integer[], BatchesIDs integer[])
+RETURNS TABLE (InvoiceId integer, PaymentId integer, BatchId integer, VeltalixTransactionId integer, InvoiceNumber varchar, InvoiceDate timestamp,
+  Amount numeric, Notes text)
+LANGUAGE sql STABLE AS $$
+  SELECT i.InvoiceID, k.PaymentID, coalesce(bp.BatchID, 0), bp.ProviderPaymentID, i.InvoiceNumber, i.InvoiceDate,
+    coalesce((SELECT sum(a.Amount) FROM AppliedPaymentsAP a WHERE a.PaymentID = k.PaymentID AND a.InvoiceID = k.InvoiceID AND NOT a.IsDeleted), i.Amount),
+    i.VendorNotes
+  FROM LinkInvoiceToPayment k JOIN Invoices i ON i.InvoiceID = k.InvoiceID
+  LEFT JOIN APAutomationBatchPayments bp ON bp.PaymentID = k.PaymentID AND bp.BatchID = ANY($2)
+  WHERE k.PaymentID = ANY($1) AND NOT k.IsDeleted ORDER BY k.PaymentID, i.InvoiceNumber
+$$;
+CREATE OR REPLACE FUNCTION AP_GetAvidPaymentsInvoices_APAutomation(PaymentsIDs integer[], BatchesIDs integer[])
+RETURNS TABLE (InvoiceId integer, PaymentId integer, BatchId integer, AvidPaymentId integer, InvoiceNumber varchar, InvoiceDate timestamp,
+  Amount numeric, Notes text)
+LANGUAGE sql STABLE AS $$ SELECT * FROM AP_GetVeltalixPaymentsInvoices_APAutomation($1, $2) $$;
+
+-- @PaymentsIDs, @BatchesIDs -> the child payments Avid split those payments into in those batches ("AvidChildPayments").
+CREATE OR REPLACE FUNCTION AP_GetAvidChildPayments_APAutomation(PaymentsIDs integer[], BatchesIDs integer[])
+RETURNS TABLE (ChildPaymentId integer, PaymentId integer, BatchId integer, BatchPaymentId integer, AvidChildPaymentId integer, AvidParentPaymentId integer,
+  AvidChildPaymentStatus varchar, AvidChildPaymentMethod varchar, AvidChildPaymentAmount numeric, DateCreated timestamp, Notes text)
+LANGUAGE sql STABLE AS $$
+  SELECT ch.ChildPaymentID, bp.PaymentID, bp.BatchID, bp.BatchPaymentID, ch.AvidChildPaymentID, bp.ProviderPaymentID, ch.AvidChildPaymentStatus,
+    ch.AvidChildPaymentMethod, ch.AvidChildPaymentAmount, ch.DateCreated, ch.Notes
+  FROM APAutomationChildPayments ch JOIN APAutomationBatchPayments bp ON bp.BatchPaymentID = ch.BatchPaymentID
+  WHERE bp.PaymentID = ANY($1) AND bp.BatchID = ANY($2) ORDER BY bp.PaymentID, ch.ChildPaymentID
+$$;
