@@ -321,8 +321,9 @@ LANGUAGE sql AS $$ SELECT ApproveInvoice($1, $2, $3, $4, $5, $6) $$;
 CREATE OR REPLACE FUNCTION ap_checknum(CheckNumber text) RETURNS bigint
 LANGUAGE sql IMMUTABLE AS $$ SELECT CASE WHEN $1 ~ '^[0-9]{1,18}$' THEN $1::bigint ELSE 0 END $$;
 
--- A payment as Payment(dr) and the payment viewer read it, with its association, account and
--- (for one invoice) the invoice it pays.
+-- A payment as Payment(dr) and the payment viewer read it, with its association, account,
+-- (for one invoice) the invoice it pays, and (one sent through a payment provider) the provider's
+-- payment, status and submission date from the batch that holds it last.
 CREATE OR REPLACE FUNCTION ap_paymentrows(PaymentID integer, InvoiceID integer) RETURNS TABLE (
   PaymentID integer, ClientID integer, ClientName varchar, PaymentGLAccountID integer, AccountID integer, AccountNumber varchar, AccountName varchar,
   BankAccountNumber varchar, PaymentCCID integer, CostCenterName varchar, PayeeName varchar, PayeeType integer, PayeeID integer, PaymentType integer,
@@ -331,7 +332,7 @@ CREATE OR REPLACE FUNCTION ap_paymentrows(PaymentID integer, InvoiceID integer) 
   Printed boolean, GLTransactionID integer, APBasis integer, ARBasis integer, Voided boolean, VoidDate timestamp, VoidReason varchar, BatchID integer,
   Manual boolean, FromAPI boolean, AcceptedAPI boolean, StopPayment boolean, StopPaymentBy integer, StopPaymentDate timestamp, StopPaymentReason varchar,
   Reconciled boolean, InvoiceID integer, InvoiceNumber varchar, ILICostCenterID integer, ILIDescription varchar, PostingCodeID integer, TAcctID integer,
-  MCBClientID integer, State_ integer, ELMENIATransactionID varchar, AvidPaymentId varchar, IsAvidFinalState boolean, BatchPaymentStatus integer,
+  MCBClientID integer, State_ integer, ELMENIATransactionID varchar, AvidPaymentId integer, IsAvidFinalState boolean, BatchPaymentStatus varchar,
   SubmissionDate timestamp, SubmissionDateOffset integer, VendorCode varchar, Description varchar, PostedDate timestamp, VoidGLTransactionID integer)
 LANGUAGE sql STABLE AS $$
   SELECT p.PaymentID, p.ClientID, c.ClientName, p.PaymentGLAccountID, p.PaymentGLAccountID, a.AccountNumber, a.AccountName,
@@ -341,9 +342,10 @@ LANGUAGE sql STABLE AS $$
     p.Printed, p.GLTransactionID, p.APBasis, p.APBasis, p.Voided, p.VoidDate, p.VoidReason, p.BatchID,
     p.Manual, p.FromAPI, p.AcceptedAPI, p.StopPayment, p.StopPaymentBy, p.StopPaymentDate, p.StopPaymentReason,
     p.Reconciled, li.InvoiceID, li.InvoiceNumber, li.CostCenterID, li.Description, li.PostingCodeID, 0,
-    0, 0, NULL::varchar, NULL::varchar, false, 0,
-    NULL::timestamp, 0, v.VendorCode, p.Memo, p.PaymentDate, p.VoidGLTransactionID
+    0, 0, NULL::varchar, bp.ProviderPaymentID, false, bp.PaymentStatus,
+    bp.SubmissionDate, 0, v.VendorCode, p.Memo, p.PaymentDate, p.VoidGLTransactionID
   FROM Payments p
+  LEFT JOIN LATERAL (SELECT x.* FROM APAutomationBatchPayments x WHERE x.PaymentID = p.PaymentID ORDER BY x.BatchPaymentID DESC LIMIT 1) bp ON true
   LEFT JOIN Clients c ON c.ClientID = p.ClientID
   LEFT JOIN Accounts a ON a.AccountID = p.PaymentGLAccountID
   LEFT JOIN CostCenters cc ON cc.CostCenterID = p.PaymentCCID
