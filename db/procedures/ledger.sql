@@ -1413,8 +1413,8 @@ CREATE OR REPLACE FUNCTION MCB_GetInvoicesByARTransactions(ARTransactionIDs inte
   Voided boolean, VoidDate timestamp, VoidGLTransactionID integer, ChangeInvoiceID integer, Refund boolean, Recurring boolean,
   UsePrevAmounts boolean, RecInvCategoryID integer, SchFrequency integer, SchStartDate timestamp, SchEndType integer, SchEndDate timestamp,
   RecurringDescription varchar, APGLAccountID integer, RentalRemit boolean, GLTransactionID integer,
-  PaymentDate timestamp, PaymentCheckNumber varchar, PaymentAmount numeric,
-  ARTransactionID integer, PaymentID integer, IsPaymentVoided boolean)
+  PaymentDate timestamp, PaymentCheckNumber varchar, PaymentAmount numeric, RefNum varchar, AmountPaid numeric, RemainingAmount numeric,
+  RejectedByRefType integer, ARTransactionID integer, PaymentID integer, IsPaymentVoided boolean)
 LANGUAGE sql STABLE AS $$
   SELECT r.*, l.ARTransactionID, p.PaymentID, p.Voided
   FROM (SELECT DISTINCT k.ARTransactionID, k.InvoiceID FROM MCBARTLineItemLinks k WHERE k.ARTransactionID = ANY ($1) AND NOT k.IsDeleted) l
