@@ -1194,3 +1194,70 @@ RETURNS integer LANGUAGE sql AS $$
                     WHERE l.ARTransactionID = p_ARTransactionID AND l.EmployeeID = p_EmployeeID AND l.Type = COALESCE(p_Type, 0));
   SELECT 0;
 $$;
+
+-- ===================================================================== billing preview, bulk load (bill-ledger)
+-- BillingRecordTransactionLoader (frmBillingPreviewDX with the setting BillingPreview.UseBulkLoad = true): one call per
+-- procedure for all the checked billing records. Each takes table inputs only; tables of one column arrive as arrays,
+-- and row N of the arrays of one call describes the same record. Each gives the rows of its per-record procedure for
+-- every record (or client) listed, with the keys the loader selects them by.
+
+-- "[LoadBillingRecordTransactionItemsBulk]" (@BillingRecordIDs, @BillingItemTypes, @TAcctIDs, @PostingDates, @PostingCodeIDs,
+-- @Amounts, @ClientIDs) -> "BRI": LoadBillingRecordTransactionItems of each record, with the keys sent (BillingRecordID,
+-- BillingItemTypeID, AccountID, PostingCodeID) and the home's billing values the calculation types read.
+CREATE OR REPLACE FUNCTION LoadBillingRecordTransactionItemsBulk(p_BillingRecordIDs integer[], p_BillingItemTypes integer[], p_TAcctIDs integer[],
+  p_PostingDates timestamp[], p_PostingCodeIDs integer[], p_Amounts numeric[], p_ClientIDs integer[])
+RETURNS TABLE (SourceID integer, UnitID integer, UnitAccountID integer, UnitAccountNumber varchar,
+  UnitNumber varchar, LotNumber integer, UnitAddress varchar, OwnerID integer, OwnerName varchar, ClientID integer, ClientName varchar, ClientCode varchar,
+  GroupName varchar, GroupCode varchar, BillingRecordName varchar, BillingRecordDescription text, LineItemDescription varchar, Amount numeric,
+  PostingDate timestamp, RefNumber varchar, TAcctID integer, TAcctName varchar, CostCenterID integer, CostCenter varchar, PCCostCenterID integer,
+  PCCostCenter varchar, ARBasis integer, HOld boolean, BillingRecordID integer, BillingItemTypeID integer, AccountID integer, PostingCodeID integer,
+  BillableSQFT integer, BillingValue numeric, RentalAmount numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT t.*, r.id, r.itemtype, r.tacct, r.pcode, COALESCE(u.BillableSQFT, 0), COALESCE(u.BillingValue, 0), COALESCE(u.RentalAmount, 0)
+  FROM unnest($1, $2, $3, $4, $5, $6, $7) AS r(id, itemtype, tacct, pdate, pcode, amount, client)
+  CROSS JOIN LATERAL LoadBillingRecordTransactionItems(r.id, r.itemtype, r.tacct, r.pdate, r.pcode, r.amount, r.client) t
+  LEFT JOIN Units u ON u.UnitID = t.UnitID
+$$;
+
+-- "[GetBillingExceptionsByClientBulk]" (@ClientIDs) -> "Exceptions": GetBillingExceptionsByClient of each client, with its ClientID.
+CREATE OR REPLACE FUNCTION GetBillingExceptionsByClientBulk(p_ClientIDs integer[]) RETURNS TABLE (ClientID integer, ExceptionID integer,
+  UnitAccountID integer, ExceptionType integer, EndDate timestamp, BillingRecordID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT c.id, e.* FROM (SELECT DISTINCT x AS id FROM unnest($1) x) c CROSS JOIN LATERAL GetBillingExceptionsByClient(c.id) e
+$$;
+
+-- "[LoadRentalGroupBillingRecordItemsBulk]" (@ClientIDs, @StartDates, @EndDates, @BillingRecordIDs) -> "RGBRI":
+-- LoadRentalGroupBillingRecordItems of each rental owner record and its fee period.
+CREATE OR REPLACE FUNCTION LoadRentalGroupBillingRecordItemsBulk(p_ClientIDs integer[], p_StartDates timestamp[], p_EndDates timestamp[],
+  p_BillingRecordIDs integer[])
+RETURNS TABLE (ClientID integer, BillingRecordID integer, StartDate timestamp, EndDate timestamp, ParentUnitAccountID integer, UnitID integer,
+               RentsCharged numeric(19,4), RentsReceived numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT g.* FROM (SELECT DISTINCT * FROM unnest($1, $2, $3, $4) AS x(client, startdate, enddate, id)) r
+  CROSS JOIN LATERAL LoadRentalGroupBillingRecordItems(r.client, r.startdate, r.enddate, r.id) g
+$$;
+
+-- "[LoadRentalMgmtFeeTypesForBillingBulk]" (@ClientIDs, @SystemRentalFeeTypeIDs) -> "RFT": LoadRentalMgmtFeeTypesForBilling of each
+-- client and fee type, with its ClientID.
+CREATE OR REPLACE FUNCTION LoadRentalMgmtFeeTypesForBillingBulk(p_ClientIDs integer[], p_SystemRentalFeeTypeIDs integer[])
+RETURNS TABLE (ClientID integer, RentalFeeID integer, UnitID integer, FeeType integer, Amount numeric(19,4), MinimumAmount numeric(19,4),
+               SystemRentalFeeTypeID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT r.client, f.* FROM (SELECT DISTINCT * FROM unnest($1, $2) AS x(client, feetype)) r
+  CROSS JOIN LATERAL LoadRentalMgmtFeeTypesForBilling(r.client, r.feetype) f
+$$;
+
+-- "[GetTotalSQFootageBulk]" (@ClientIDs, @BillingRecordIDs) -> "TotalSQFT": GetTotalSQFootage of each record, as BillableSQFT.
+CREATE OR REPLACE FUNCTION GetTotalSQFootageBulk(p_ClientIDs integer[], p_BillingRecordIDs integer[])
+RETURNS TABLE (ClientID integer, BillingRecordID integer, BillableSQFT integer)
+LANGUAGE sql STABLE AS $$
+  SELECT r.client, r.id, s.TotalSQFT FROM (SELECT DISTINCT * FROM unnest($1, $2) AS x(client, id)) r
+  CROSS JOIN LATERAL GetTotalSQFootage(r.client, r.id) s
+$$;
+
+-- "[LoadUnitBillingRecordItemFieldsBulk]" (@ClientIDs) -> "BRIF": LoadUnitBillingRecordItemFields of each client, with its ClientID.
+CREATE OR REPLACE FUNCTION LoadUnitBillingRecordItemFieldsBulk(p_ClientIDs integer[]) RETURNS TABLE (ClientID integer, UnitID integer,
+  BillableSQFT integer, BillingValue numeric, PercentOwnership numeric, PercentOther numeric, ParameterID integer, ParameterValue numeric)
+LANGUAGE sql STABLE AS $$
+  SELECT c.id, f.* FROM (SELECT DISTINCT x AS id FROM unnest($1) x) c CROSS JOIN LATERAL LoadUnitBillingRecordItemFields(c.id) f
+$$;

@@ -1806,8 +1806,8 @@ LANGUAGE sql AS $$
   WHERE NOT q.Output AND NOT q.IsDeleted ORDER BY q.ClientID, q.UnitAccountID;
 $$;
 
--- 070 ClientCouponOutput: a client's homeowner accounts with their lockbox code (the client's
--- coupon data; the caller's table input of billing records is not needed to find them).
+-- 070 ClientCouponOutput: a client's homeowner accounts with their lockbox code and the billing
+-- records kept on each account (the client's coupon data).
 CREATE OR REPLACE FUNCTION payments_coupon_rows(p_clientid integer)
 RETURNS TABLE (ClientID integer, ClientName varchar, UnitAccountID integer, AccountNumber varchar, DisplayName varchar, Address1 varchar, City varchar, State varchar,
                ZipCode varchar, LockboxCode varchar, TAcctID integer, BillingRecordID integer, BRFrequency integer, BRAmount numeric(19,4), BRStartDate timestamp,
@@ -1821,11 +1821,25 @@ LANGUAGE sql AS $$
   WHERE ua.ClientID = p_clientid AND NOT ua.IsDeleted ORDER BY ua.AccountNumber;
 $$;
 
-CREATE OR REPLACE FUNCTION LoadClientCouponData(p_clientid integer)
+-- ClientCouponOutput.GetCouponData: "[LoadClientCouponData]" (@BillingRecordIDs, a table input, then @ClientID) -> "CD": for
+-- each billing record listed, a row for each account it bills: the account's own records, and the homes (BillingRecordItems)
+-- of the client's records with their current accounts.
+CREATE OR REPLACE FUNCTION LoadClientCouponData(p_billingrecordids integer[], p_clientid integer)
 RETURNS TABLE (ClientID integer, ClientName varchar, UnitAccountID integer, AccountNumber varchar, DisplayName varchar, Address1 varchar, City varchar, State varchar,
                ZipCode varchar, LockboxCode varchar, TAcctID integer, BillingRecordID integer, BRFrequency integer, BRAmount numeric(19,4), BRStartDate timestamp,
                BREndDate timestamp, IncludeQRCodeStatements boolean)
-LANGUAGE sql AS $$ SELECT * FROM payments_coupon_rows(p_clientid) $$;
+LANGUAGE sql AS $$
+  WITH r AS (SELECT * FROM payments_coupon_rows(p_clientid))
+  SELECT r.* FROM r WHERE r.BillingRecordID = ANY (p_billingrecordids)
+  UNION ALL
+  SELECT a.ClientID, a.ClientName, a.UnitAccountID, a.AccountNumber, a.DisplayName, a.Address1, a.City, a.State, a.ZipCode, a.LockboxCode,
+         COALESCE(NULLIF(b.TAcctID, 0), a.TAcctID), b.BillingRecordID, b.Frequency, b.Amount, b.StartDate, b.EndDate, a.IncludeQRCodeStatements
+  FROM BillingRecords b JOIN BillingRecordItems i ON i.BillingRecordID = b.BillingRecordID
+  JOIN UnitAccounts ua ON ua.UnitID = i.UnitID AND ua.IsCurrent AND NOT ua.IsDeleted
+  JOIN LATERAL (SELECT x.* FROM r x WHERE x.UnitAccountID = ua.UnitAccountID LIMIT 1) a ON true
+  WHERE b.BillingRecordID = ANY (p_billingrecordids) AND b.ClientID = p_clientid AND COALESCE(b.UnitAccountID, 0) = 0 AND NOT COALESCE(b.IsDeleted, false)
+  ORDER BY 4;
+$$;
 
 -- The coupons queued for a client's homeowner accounts (CouponQueueID marks them output after).
 CREATE OR REPLACE FUNCTION LoadClientQueueCouponData(p_clientid integer)

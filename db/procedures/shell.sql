@@ -1847,3 +1847,17 @@ LANGUAGE sql STABLE AS $$
   FROM GetOutgoingACHClientItemsPerBank($1, $2) i JOIN Clients c ON c.ClientID = i.ClientID
   GROUP BY i.ClientID, i.ClientName, i.EIN, c.InActive ORDER BY i.ClientName
 $$;
+
+-- MailingMatrixSettings.BulkSave (UnitAccountContact.Save, the contact's mailing matrix): "[SaveMailingMatrixSettings]" @settings,
+-- a table of (MailingMatrixID, Mail, Email, UserType, RefID, UserID) as jsonb -> each row kept as SaveMailingMatrixSetting keeps
+-- one, so LoadMailingMatrixItems reads them back as set.
+CREATE OR REPLACE FUNCTION SaveMailingMatrixSettings(p_settings jsonb) RETURNS void
+LANGUAGE plpgsql AS $$
+DECLARE r record;
+BEGIN
+  FOR r IN SELECT * FROM jsonb_to_recordset(COALESCE(p_settings, '[]'))
+           AS x(mailingmatrixid integer, mail boolean, email boolean, usertype integer, refid integer, userid integer) LOOP
+    PERFORM SaveMailingMatrixSetting(r.mailingmatrixid, COALESCE(r.mail, false), COALESCE(r.email, false), COALESCE(r.usertype, 0),
+                                     COALESCE(r.refid, 0), r.userid);
+  END LOOP;
+END $$;
