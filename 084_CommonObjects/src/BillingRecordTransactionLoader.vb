@@ -406,8 +406,8 @@ Public Class BillingRecordTransactionLoader
                                     Case 0
                                         ' Flat rate
                                     Case -1
-                                        ' Split the amount equally among all loaded items
-                                        tempBr.Amount = RoundCurrency(br.Rounding, Math.Round(br.Amount / Dstemp.Tables("BRI").Rows.Count, 2))
+                                        ' Split the amount equally among the record's loaded items
+                                        tempBr.Amount = RoundCurrency(br.Rounding, Math.Round(br.Amount / dr.Length, 2))
                                     Case -2
                                         ' Calculate fraction based on each unit's billable sq. ft.
                                         Dim total_sq_ft_row As DataRow = Dstemp.Tables("TotalSQFT").Select("ClientID=" & br.ClientID & " AND BillingRecordID=" & br.BillingRecordID).FirstOrDefault
