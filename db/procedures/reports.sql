@@ -3918,3 +3918,110 @@ LANGUAGE sql STABLE AS $$
     AND (coalesce($3, false) OR NOT c.InActive) AND (coalesce($4, false) OR NOT c.IsTrainingClient)
   ORDER BY c.ClientName, a.AccountNumber
 $$;
+
+-- Reports named through variables
+
+-- frmReports_WinForms (ClientListByCounty, ClientListByManager) through DataGridReportGrouped:
+-- "LoadAllClientsByCounty" / "LoadAllClientsByManager" (@UserID) -> the associations not deleted, grouped by
+-- the official county ("County") or the manager ("Manager"); every column is shown but the group's.
+CREATE OR REPLACE FUNCTION LoadAllClientsByCounty(p_UserID integer)
+RETURNS TABLE ("County" varchar, "Client" varchar, "Code" varchar, "Address" varchar, "City" varchar, "State" varchar, "Zip" varchar,
+  "Phone" varchar, "Manager" varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(c.OfficialCounty, '')::varchar, c.ClientName::varchar, c.ClientCode::varchar, c.OfficialAddress1::varchar, c.OfficialCity::varchar,
+         c.OfficialState::varchar, c.OfficialZip::varchar, c.OfficialPhone::varchar, coalesce(c.ManagerName, '')::varchar
+  FROM ClientDetail c WHERE NOT c.IsDeleted
+  ORDER BY 1, c.ClientName
+$$;
+
+CREATE OR REPLACE FUNCTION LoadAllClientsByManager(p_UserID integer)
+RETURNS TABLE ("Manager" varchar, "Client" varchar, "Code" varchar, "Address" varchar, "City" varchar, "State" varchar, "Zip" varchar,
+  "County" varchar, "Phone" varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(c.ManagerName, '')::varchar, c.ClientName::varchar, c.ClientCode::varchar, c.OfficialAddress1::varchar, c.OfficialCity::varchar,
+         c.OfficialState::varchar, c.OfficialZip::varchar, c.OfficialCounty::varchar, c.OfficialPhone::varchar
+  FROM ClientDetail c WHERE NOT c.IsDeleted
+  ORDER BY 1, c.ClientName
+$$;
+
+-- The vendors a vendor report of frmVendors covers (@ClientID, @DivisionID): those assigned to the association
+-- (VendorAssignments RefType 1), else to an association of the division, else (both 0) every vendor not deleted.
+CREATE OR REPLACE FUNCTION rprt_vendors_in_scope(p_clientid integer, p_divisionid integer) RETURNS SETOF Vendors
+LANGUAGE sql STABLE AS $$
+  SELECT v.* FROM Vendors v
+  WHERE NOT coalesce(v.IsDeleted, false)
+    AND ((coalesce(p_clientid, 0) = 0 AND coalesce(p_divisionid, 0) = 0)
+         OR EXISTS (SELECT 1 FROM VendorAssignments a LEFT JOIN Clients c ON c.ClientID = a.RefID
+                    WHERE a.VendorID = v.VendorID AND a.RefType = 1 AND NOT coalesce(a.DoNotAllow, false)
+                      AND ((coalesce(p_clientid, 0) <> 0 AND a.RefID = p_clientid)
+                           OR (coalesce(p_clientid, 0) = 0 AND c.DivisionID = p_divisionid))))
+$$;
+
+-- frmVendors.tsbPrint, "Alphabetical Listing": "LoadAllVendorsAlphabetically" (@ClientID, @DivisionID) -> the vendors by name.
+CREATE OR REPLACE FUNCTION LoadAllVendorsAlphabetically(p_ClientID integer, p_DivisionID integer)
+RETURNS TABLE ("Vendor" varchar, "Location" varchar, "Address" varchar, "City" varchar, "State" varchar, "Zip" varchar, "Phone" varchar,
+  "Email" varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT v.CompanyName::varchar, v.Location::varchar, v.Address1::varchar, v.City::varchar, v.State::varchar, v.Zip::varchar, v.Phone::varchar,
+         v.Email::varchar
+  FROM rprt_vendors_in_scope($1, $2) v ORDER BY v.CompanyName, v.Location, v.VendorID
+$$;
+
+-- "By Vendor Activity Type": grouped by "VendorType", a vendor under each activity type linked to it (else its
+-- primary activity type).
+CREATE OR REPLACE FUNCTION LoadAllVendorsByActivityType(p_ClientID integer, p_DivisionID integer)
+RETURNS TABLE ("VendorType" varchar, "Vendor" varchar, "Location" varchar, "City" varchar, "State" varchar, "Phone" varchar, "Email" varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(t.ActivityType, v.PrimaryActivityType, '')::varchar, v.CompanyName::varchar, v.Location::varchar, v.City::varchar,
+         v.State::varchar, v.Phone::varchar, v.Email::varchar
+  FROM rprt_vendors_in_scope($1, $2) v
+  LEFT JOIN (LinkVendorToActivityType l JOIN VendorActivityTypes t ON t.ActivityTypeID = l.ActivityTypeID AND NOT t.IsDeleted)
+    ON l.VendorID = v.VendorID
+  ORDER BY 1, v.CompanyName, v.Location, v.VendorID
+$$;
+
+-- "By Location": grouped by "CompanyName", each of the company's locations.
+CREATE OR REPLACE FUNCTION LoadAllVendorsByName(p_ClientID integer, p_DivisionID integer)
+RETURNS TABLE ("CompanyName" varchar, "Location" varchar, "Address" varchar, "City" varchar, "State" varchar, "Zip" varchar, "Phone" varchar,
+  "Email" varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT coalesce(v.CompanyName, '')::varchar, v.Location::varchar, v.Address1::varchar, v.City::varchar, v.State::varchar, v.Zip::varchar,
+         v.Phone::varchar, v.Email::varchar
+  FROM rprt_vendors_in_scope($1, $2) v ORDER BY 1, v.Location, v.VendorID
+$$;
+
+-- "1099 Info": "[LoadVendor1099Report]" -> the vendors that require a 1099 with their tax ids as stored (encrypted;
+-- DataGridReportGrouped decrypts the columns "Federal Tax ID" and "SSN").
+CREATE OR REPLACE FUNCTION LoadVendor1099Report(p_ClientID integer, p_DivisionID integer)
+RETURNS TABLE ("Vendor" varchar, "Location" varchar, "Sole Proprietor" varchar, "Address" varchar, "City" varchar, "State" varchar,
+  "Zip" varchar, "Federal Tax ID" varchar, "SSN" varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT v.CompanyName::varchar, v.Location::varchar, (CASE WHEN coalesce(v.IsSoleProprietor, false) THEN v.SoleProprietorName END)::varchar,
+         (CASE WHEN coalesce(v.SameAsLocation, true) THEN v.Address1 ELSE v.RemitAddress1 END)::varchar,
+         (CASE WHEN coalesce(v.SameAsLocation, true) THEN v.City ELSE v.RemitCity END)::varchar,
+         (CASE WHEN coalesce(v.SameAsLocation, true) THEN v.State ELSE v.RemitState END)::varchar,
+         (CASE WHEN coalesce(v.SameAsLocation, true) THEN v.Zip ELSE v.RemitZip END)::varchar,
+         coalesce(v.FedTaxID, '')::varchar, coalesce(v.SSNum, '')::varchar
+  FROM rprt_vendors_in_scope($1, $2) v WHERE coalesce(v.Requires1099, false)
+  ORDER BY v.CompanyName, v.Location, v.VendorID
+$$;
+
+-- Vendor1099DetailReport.RunReport: "[GetVendor1099DetailData]" (@ClientID, @TreatCDInvoicesAsStandard, @PeriodEndDate,
+-- @PeriodStartDate) -> one association's checks to 1099 vendors in the period (as GetVendor1099AllDetailData).
+CREATE OR REPLACE FUNCTION GetVendor1099DetailData(p_clientid integer, p_treatcdasstandard boolean, p_periodend timestamp, p_periodstart timestamp)
+RETURNS TABLE (VendorID integer, CompanyName varchar, FederalTaxID varchar, EIN varchar, Requires1099 boolean, ClientID integer, ClientName varchar,
+               LegalName varchar, PaymentID integer, CheckNumber varchar, CheckAmount numeric(19,4), PaymentDate timestamp, Memo varchar)
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM GetVendor1099AllDetailData(p_treatcdasstandard, p_periodend, p_periodstart) d WHERE d.ClientID = p_clientid
+$$;
+
+-- DelinquencyProcessing.ValidateRecipients: "GetDelinquencyLetterRecipientsForUnitAccounts" (@UnitAccountIDs, a table of
+-- one ID column, as integer[]) -> the letter recipients of each of those homeowner accounts (none for an account without).
+CREATE OR REPLACE FUNCTION GetDelinquencyLetterRecipientsForUnitAccounts(p_UnitAccountIDs integer[])
+RETURNS TABLE (ContactID integer, UnitAccountID integer, Recipient varchar, FirstName1 varchar, LastName1 varchar, InCareOf varchar,
+  MailingUnitNumber varchar, MailingAddress1 varchar, MailingAddress2 varchar, MailingCity varchar, MailingState varchar, MailingZip varchar,
+  MailingCountry varchar, RecipientEmail varchar, RecipientHomePhone varchar, RecipientCellPhone varchar, RecipientWorkPhone varchar,
+  RecipientOtherPhone varchar, RecipientIsRenter boolean, Username varchar, Password varchar, IsOwner boolean, DeliveryMethod integer)
+LANGUAGE sql STABLE AS $$
+  SELECT r.* FROM unnest($1) AS id CROSS JOIN LATERAL rprt_letter_recipients(id) r
+$$;
