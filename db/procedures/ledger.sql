@@ -1467,3 +1467,40 @@ LANGUAGE sql STABLE AS $$
   WHERE cc.ClientID = ANY ($1) AND NOT coalesce(cc.IsDeleted, false)
   ORDER BY cc.ClientID, cc.CostCenterNumber, cc.CostCenterID
 $$;
+
+-- 085 LoadFunctionsData.LoadGLTransactionFromID: "[APLoadGLTransactionFromTransactionID]" @GLTransactionID -> "GLEntries":
+-- every live line of the GL transaction with its account, as GLRecord(row) reads it (its casts take no nulls).
+CREATE OR REPLACE FUNCTION APLoadGLTransactionFromTransactionID(GLTransactionID integer)
+RETURNS TABLE (GLID integer, ClientID integer, TransactionID integer, AccountID integer, AccountName varchar, AccountNumber varchar, Debit boolean,
+  Amount numeric, IsDeleted boolean, DateCreated timestamp, PostingDate timestamp, Source integer, CostCenterID integer, Description varchar,
+  Reconciled boolean, ReconciledID integer, CreatedBy integer, LastModified timestamp, ModifiedBy integer, LongDescription text)
+LANGUAGE sql STABLE AS $$
+  SELECT g.GLID, g.ClientID, g.TransactionID, g.AccountID, a.AccountName, a.AccountNumber, g.Debit, g.Amount, g.IsDeleted, g.DateCreated,
+    coalesce(g.PostingDate, g.DateCreated), coalesce(g.Source, 0), coalesce(g.CostCenterID, 0), coalesce(g.Description, ''),
+    coalesce(g.Reconciled, false), coalesce(g.ReconciledID, 0), coalesce(g.CreatedBy, 0), g.LastModified, g.ModifiedBy, g.LongDescription
+  FROM GeneralLedger g LEFT JOIN Accounts a ON a.AccountID = g.AccountID
+  WHERE g.TransactionID = $1 AND NOT coalesce(g.IsDeleted, false) ORDER BY g.GLID
+$$;
+
+-- MCBArTransaction.ReverseMCBEntriesFromInvoiceId: "[MCB_LoadARTransactionDetailFromInvoiceID]" @InvoiceID -> "AR": the
+-- corporate accounting entries (under the account -ClientID) of the invoice, read by ARTransaction(row); the caller skips the
+-- reversed ones.
+CREATE OR REPLACE FUNCTION MCB_LoadARTransactionDetailFromInvoiceID(InvoiceID integer)
+RETURNS SETOF ARTransactions LANGUAGE sql STABLE AS $$
+  SELECT a.* FROM ARTransactions a
+  WHERE a.UnitAccountID < 0 AND NOT coalesce(a.IsDeleted, false) AND coalesce(a.ReversalID, 0) = 0
+    AND (a.RefundInvoiceID = $1 OR a.ARTransactionID IN (SELECT l.ARTransactionID FROM MCBARTLineItemLinks l WHERE l.InvoiceID = $1 AND NOT l.IsDeleted))
+  ORDER BY a.ARTransactionID
+$$;
+
+-- MCBArTransaction.ReverseMCBEntriesFromPaymentId: "[MCB_LoadARTransactionDetailFromPaymentID]" @PaymentID -> "AR": the
+-- corporate accounting entries Payment posted when it paid the invoices it pays (source MCB, dated the payment's date).
+CREATE OR REPLACE FUNCTION MCB_LoadARTransactionDetailFromPaymentID(PaymentID integer)
+RETURNS SETOF ARTransactions LANGUAGE sql STABLE AS $$
+  SELECT a.* FROM ARTransactions a
+  JOIN Payments p ON p.PaymentID = $1 AND a.PostingDate::date = p.PaymentDate::date
+  WHERE a.UnitAccountID < 0 AND a.Source = 12 AND NOT coalesce(a.IsDeleted, false) AND coalesce(a.ReversalID, 0) = 0
+    AND a.RefundInvoiceID IN (SELECT l.InvoiceID FROM LinkInvoiceToPayment l WHERE l.PaymentID = $1 AND NOT l.IsDeleted
+                              UNION SELECT x.InvoiceID FROM AppliedPaymentsAP x WHERE x.PaymentID = $1 AND NOT x.IsDeleted)
+  ORDER BY a.ARTransactionID
+$$;
