@@ -2017,3 +2017,13 @@ LANGUAGE sql STABLE AS $$
   FROM APAutomationChildPayments ch JOIN APAutomationBatchPayments bp ON bp.BatchPaymentID = ch.BatchPaymentID
   WHERE bp.PaymentID = ANY($1) AND bp.BatchID = ANY($2) ORDER BY bp.PaymentID, ch.ChildPaymentID
 $$;
+
+-- MgmtCoFunctions.CheckVoidPostingDate / CheckPostingDate: "[LoadMgmtCoPostingLimitDays]" (a scalar) -> the management
+-- company's posting limit in days (0 or none: no limit checked).
+CREATE OR REPLACE FUNCTION LoadMgmtCoPostingLimitDays() RETURNS integer
+LANGUAGE sql STABLE AS $$ SELECT coalesce((SELECT m.PostingLimitDays FROM MgmtCoSettings m ORDER BY m.MgmtCoID LIMIT 1), 0) $$;
+
+-- VendorCreditApplication.CreditMemo: "[LoadVendorInvoiceCredit]" @CreditMemoID -> "VC": the vendor credit the application
+-- draws on, as VendorCreditMemo(row) reads it.
+CREATE OR REPLACE FUNCTION LoadVendorInvoiceCredit(CreditMemoID integer) RETURNS SETOF APVendorCreditRow
+LANGUAGE sql STABLE AS $$ SELECT * FROM ap_vendorcreditrows() r WHERE r.VendorCreditID = $1 $$;
