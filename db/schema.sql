@@ -5797,3 +5797,12 @@ CREATE TABLE IF NOT EXISTS APAutomationStatuses (
   StatusName varchar(50),
   StatusColor varchar(20)
 );
+
+-- frmGroupLockboxSettings: a group's lockbox posting codes and the transaction account (-1: all) their payments go to.
+CREATE TABLE IF NOT EXISTS GroupLockboxSettings (
+  LinkID serial PRIMARY KEY,
+  GroupID integer NOT NULL DEFAULT 0,
+  PostingCodeID integer NOT NULL DEFAULT 0,
+  TAcctID integer NOT NULL DEFAULT 0,
+  IsDeleted boolean NOT NULL DEFAULT false
+);

@@ -415,12 +415,13 @@ RETURNS TABLE (ClientID integer, ClientName varchar, BankID integer, UnitAccount
                Balance numeric(19,4), NextDuesAmount numeric(19,4), Hold boolean, TAcctID integer, AccountNumbersRun integer)
 LANGUAGE sql AS $$ SELECT * FROM payments_validation_rows(p_clientid, p_postingcodeid, true) r WHERE r.Balance > 0 $$;
 
--- frmGroupLockboxSettings: a group's lockbox codes (GroupLockboxSetting(row)).
+-- frmGroupLockboxSettings: a group's lockbox code settings (GroupLockboxSetting(row)), as SaveGroupLockboxSetting keeps them.
 CREATE OR REPLACE FUNCTION LoadGroupLockboxCodes(p_groupid integer)
-RETURNS TABLE (GroupID integer, ClientID integer, PostingCodeID integer, LockboxCode varchar, PostingCode varchar)
+RETURNS TABLE (LinkID integer, GroupID integer, ClientID integer, PostingCodeID integer, TAcctID integer, LockboxCode varchar, PostingCode varchar)
 LANGUAGE sql AS $$
-  SELECT g.GroupID, g.ClientID, lc.PostingCodeID, lc.LockboxCode, lc.PostingCode
-  FROM Groups g JOIN payments_lockbox_codes() lc ON lc.ClientID = g.ClientID WHERE g.GroupID = p_groupid ORDER BY lc.LockboxCode;
+  SELECT s.LinkID, s.GroupID, g.ClientID, s.PostingCodeID, s.TAcctID, pc.LockboxCode, pc.PostingCode
+  FROM GroupLockboxSettings s JOIN Groups g ON g.GroupID = s.GroupID LEFT JOIN PostingCodes pc ON pc.PostingCodeID = s.PostingCodeID
+  WHERE s.GroupID = p_groupid AND NOT s.IsDeleted ORDER BY pc.LockboxCode, s.LinkID;
 $$;
 
 -- 070 AutomatedBankingIntegration.IsValidBankID: 0 invalid, 1 a lockbox bank.
@@ -2209,4 +2210,41 @@ CREATE OR REPLACE FUNCTION LoadRunInterestProcesses()
 RETURNS TABLE (RunProcessID integer, "ProcessName" varchar, Description varchar, LastRun timestamp)
 LANGUAGE sql AS $$
   SELECT r.RunProcessID, r.ProcessName, r.Description, r.LastRun FROM InterestRunProcesses r WHERE NOT r.IsDeleted ORDER BY r.ProcessName, r.RunProcessID;
+$$;
+
+-- ClientCouponOutput (coupon files): "dbo.[GetDefaultBankAccountNumber]<ClientID>" (a scalar) -> the bank account number of the
+-- client's default bank account (its first active operating one, as LoadDefaultAutomationBankAccount picks it).
+CREATE OR REPLACE FUNCTION GetDefaultBankAccountNumber(p_clientid integer)
+RETURNS varchar LANGUAGE sql AS $$
+  SELECT a.BankAccountNumber FROM Accounts a
+  WHERE a.ClientID = p_clientid AND a.BankID > 0 AND NOT COALESCE(a.IsDeleted, false) AND NOT COALESCE(a.Inactive, false)
+  ORDER BY COALESCE(a.Reserve, false), a.AccountNumber LIMIT 1;
+$$;
+
+-- GroupLockboxSetting.Save: "[SaveGroupLockboxSetting]" @LinkID, @GroupID, @PostingCodeID, @TAcctID, @IsDeleted -> a new
+-- setting (LinkID 0) is added, an existing one changed or flagged deleted; LoadGroupLockboxCodes reads them back.
+CREATE OR REPLACE FUNCTION SaveGroupLockboxSetting(p_linkid integer, p_groupid integer, p_postingcodeid integer, p_tacctid integer, p_isdeleted boolean)
+RETURNS TABLE (LinkID integer) LANGUAGE plpgsql AS $$
+DECLARE id_ integer := p_linkid;
+BEGIN
+  IF COALESCE(id_, 0) <= 0 THEN
+    INSERT INTO GroupLockboxSettings (GroupID) VALUES (p_groupid) RETURNING GroupLockboxSettings.LinkID INTO id_;
+  END IF;
+  UPDATE GroupLockboxSettings s SET GroupID = p_groupid, PostingCodeID = COALESCE(p_postingcodeid, 0), TAcctID = COALESCE(p_tacctid, 0),
+    IsDeleted = COALESCE(p_isdeleted, false) WHERE s.LinkID = id_;
+  RETURN QUERY SELECT id_;
+END $$;
+
+-- frmChangeOwnerWizard (at the end): "[FixAppliedPaymentsOnReversedTransactions]" -> the live applications of a charge or payment
+-- that has since been reversed are reversed too (as of the reversing entry's date) and the charges they paid are open again.
+CREATE OR REPLACE FUNCTION FixAppliedPaymentsOnReversedTransactions()
+RETURNS void LANGUAGE sql AS $$
+  WITH fixed AS (
+    UPDATE AppliedPayments ap SET Reversed = true, LastModified = LOCALTIMESTAMP,
+      ReversalDate = COALESCE((SELECT max(r.PostingDate) FROM ARTransactions r WHERE r.ReversalID IN (ap.ARTransChargeID, ap.ARTransPaymentID)
+                               AND NOT COALESCE(r.IsDeleted, false)), LOCALTIMESTAMP)
+    WHERE NOT ap.Reversed AND NOT COALESCE(ap.IsDeleted, false)
+      AND EXISTS (SELECT 1 FROM ARTransactions t WHERE t.ARTransactionID IN (ap.ARTransChargeID, ap.ARTransPaymentID) AND COALESCE(t.Reversed, false))
+    RETURNING ap.ARTransChargeID)
+  UPDATE ARTransactions SET FullyApplied = false, FullyAppliedDate = NULL WHERE ARTransactionID IN (SELECT f.ARTransChargeID FROM fixed f);
 $$;
