@@ -1823,22 +1823,51 @@ $$;
 
 -- ClientCouponOutput.GetCouponData: "[LoadClientCouponData]" (@BillingRecordIDs, a table input, then @ClientID) -> "CD": for
 -- each billing record listed, a row for each account it bills: the account's own records, and the homes (BillingRecordItems)
--- of the client's records with their current accounts.
+-- of the client's records with their current accounts. Each row carries what the coupon formats print: the owner contact
+-- (its mailing address, or the home's where it is the same as the unit), the home, the association's official address,
+-- its lockbox code's bank (remit address, lockbox and scan line settings), its late fee terms, and the home's value of
+-- the billing parameter a record's CalcType names (PercentValue).
 CREATE OR REPLACE FUNCTION LoadClientCouponData(p_billingrecordids integer[], p_clientid integer)
 RETURNS TABLE (ClientID integer, ClientName varchar, UnitAccountID integer, AccountNumber varchar, DisplayName varchar, Address1 varchar, City varchar, State varchar,
                ZipCode varchar, LockboxCode varchar, TAcctID integer, BillingRecordID integer, BRFrequency integer, BRAmount numeric(19,4), BRStartDate timestamp,
-               BREndDate timestamp, IncludeQRCodeStatements boolean)
+               BREndDate timestamp, IncludeQRCodeStatements boolean, GroupID integer, Entity varchar, FirstName1 varchar, LastName1 varchar, FirstName2 varchar,
+               LastName2 varchar, InCareOf varchar, Email1 varchar, Address2 varchar, Country varchar, UnitNumber varchar, UnitAddress1 varchar, UnitAddress2 varchar,
+               UnitCity varchar, UnitState varchar, UnitZipCode varchar, UnitCountry varchar, UnitUnitNumber varchar, BillableSQFT integer, BillingValue numeric(19,4),
+               PercentValue numeric, LegalName varchar, ClientLegalName varchar, ClientCode varchar, MgmtCoID integer, OfficialAddress1 varchar, OfficialAddress2 varchar,
+               OfficialAddress3 varchar, OfficialCity varchar, OfficialState varchar, OfficialZip varchar, OfficialPhone varchar, OfficialFax varchar, RemitAddress1 varchar,
+               RemitAddress2 varchar, RemitCity varchar, RemitState varchar, RemitZip varchar, LockboxType integer, ScanLineType integer, RemoveTAcctExtension boolean,
+               CouponSettingID integer, StatementLateDays integer, StatementLateFee numeric(19,4), LateFeePercentage numeric(19,4), TACode varchar, r_DisplayName varchar,
+               r_Entity varchar, Include boolean)
 LANGUAGE sql AS $$
-  WITH r AS (SELECT * FROM payments_coupon_rows(p_clientid))
-  SELECT r.* FROM r WHERE r.BillingRecordID = ANY (p_billingrecordids)
-  UNION ALL
-  SELECT a.ClientID, a.ClientName, a.UnitAccountID, a.AccountNumber, a.DisplayName, a.Address1, a.City, a.State, a.ZipCode, a.LockboxCode,
-         COALESCE(NULLIF(b.TAcctID, 0), a.TAcctID), b.BillingRecordID, b.Frequency, b.Amount, b.StartDate, b.EndDate, a.IncludeQRCodeStatements
-  FROM BillingRecords b JOIN BillingRecordItems i ON i.BillingRecordID = b.BillingRecordID
-  JOIN UnitAccounts ua ON ua.UnitID = i.UnitID AND ua.IsCurrent AND NOT ua.IsDeleted
-  JOIN LATERAL (SELECT x.* FROM r x WHERE x.UnitAccountID = ua.UnitAccountID LIMIT 1) a ON true
-  WHERE b.BillingRecordID = ANY (p_billingrecordids) AND b.ClientID = p_clientid AND COALESCE(b.UnitAccountID, 0) = 0 AND NOT COALESCE(b.IsDeleted, false)
-  ORDER BY 4;
+  SELECT ua.ClientID, c.ClientName, ua.UnitAccountID, ua.AccountNumber, COALESCE(NULLIF(o.DisplayName, ''), payments_owner_name(ua.UnitAccountID))::varchar,
+         CASE WHEN m.ToUnit THEN u.Address1 ELSE o.Address1 END, CASE WHEN m.ToUnit THEN u.City ELSE o.City END, CASE WHEN m.ToUnit THEN u.State ELSE o.State END,
+         CASE WHEN m.ToUnit THEN u.ZipCode ELSE o.ZipCode END, lc.LockboxCode, COALESCE(NULLIF(b.TAcctID, 0), lc.TAcctID), b.BillingRecordID, b.Frequency, b.Amount,
+         b.StartDate, b.EndDate, COALESCE(c.IncludeQRCodeStatements, false), ua.GroupID, o.Entity, o.FirstName1, o.LastName1, o.FirstName2, o.LastName2, o.InCareOf,
+         o.Email1, CASE WHEN m.ToUnit THEN u.Address2 ELSE o.Address2 END, CASE WHEN m.ToUnit THEN u.Country ELSE o.Country END,
+         CASE WHEN m.ToUnit THEN u.UnitNumber ELSE o.UnitNumber END, u.Address1, u.Address2, u.City, u.State, u.ZipCode, u.Country, u.UnitNumber, u.BillableSQFT,
+         u.BillingValue, (SELECT d.ParameterValue FROM UnitBillingParameterDetails d WHERE d.UnitID = ua.UnitID AND d.ParameterID = b.CalcType ORDER BY d.ID LIMIT 1),
+         c.LegalName, c.LegalName, c.ClientCode, (SELECT s.MgmtCoID FROM MgmtCoSettings s ORDER BY s.MgmtCoID LIMIT 1), c.OfficialAddress1, c.OfficialAddress2,
+         c.OfficialAddress3, c.OfficialCity, c.OfficialState, c.OfficialZip, c.OfficialPhone, c.OfficialFax, bk.RemitAddress1, bk.RemitAddress2, bk.RemitCity,
+         bk.RemitState, bk.RemitZip, bk.LockboxType, bk.ScanLineType, bk.RemoveTAcctExtension, bk.CouponSettingID, c.StatementLateDays, c.StatementLateFee,
+         c.StatementLateFeePercentage, t.SystemTAcctID, r.DisplayName, r.Entity, true
+  FROM (SELECT x.*, x.UnitAccountID AS BilledID FROM BillingRecords x WHERE COALESCE(x.UnitAccountID, 0) <> 0
+        UNION ALL
+        SELECT x.*, a.UnitAccountID FROM BillingRecords x JOIN BillingRecordItems i ON i.BillingRecordID = x.BillingRecordID
+        JOIN UnitAccounts a ON a.UnitID = i.UnitID AND a.IsCurrent AND NOT a.IsDeleted
+        WHERE x.ClientID = p_clientid AND COALESCE(x.UnitAccountID, 0) = 0) b
+  JOIN UnitAccounts ua ON ua.UnitAccountID = b.BilledID AND ua.ClientID = p_clientid AND NOT ua.IsDeleted
+  JOIN Clients c ON c.ClientID = ua.ClientID LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  LEFT JOIN LATERAL (SELECT k.* FROM LinkContactToUnitAccount l JOIN Contacts k ON k.ContactID = l.ContactID WHERE l.UnitAccountID = ua.UnitAccountID
+                     AND NOT COALESCE(l.IsDeleted, false) AND NOT COALESCE(l.IsRenter, false)
+                     ORDER BY COALESCE(l.IsPrimary, false) DESC, COALESCE(l.IsOwner, false) DESC, k.ContactID LIMIT 1) o ON true
+  LEFT JOIN LATERAL (SELECT k.* FROM LinkContactToUnitAccount l JOIN Contacts k ON k.ContactID = l.ContactID WHERE l.UnitAccountID = ua.UnitAccountID
+                     AND NOT COALESCE(l.IsDeleted, false) AND l.IsRenter ORDER BY k.ContactID LIMIT 1) r ON true
+  CROSS JOIN LATERAL (SELECT o.ContactID IS NULL OR COALESCE(o.SameAsUnit, false) OR COALESCE(o.Address1, '') = '' AS ToUnit) m
+  LEFT JOIN LATERAL (SELECT x.* FROM payments_lockbox_codes() x WHERE x.ClientID = ua.ClientID ORDER BY x.PostingCodeID LIMIT 1) lc ON true
+  LEFT JOIN Banks bk ON bk.BankID = lc.BankID
+  LEFT JOIN TransactionAccounts t ON t.TAcctID = COALESCE(NULLIF(b.TAcctID, 0), lc.TAcctID)
+  WHERE b.BillingRecordID = ANY (p_billingrecordids) AND NOT COALESCE(b.IsDeleted, false)
+  ORDER BY ua.AccountNumber;
 $$;
 
 -- The coupons queued for a client's homeowner accounts (CouponQueueID marks them output after).
