@@ -158,7 +158,7 @@ Partial Public Class ClientCouponOutput
                                 If amendmentCbRec.CalcType = -1 Then
                                     amendmentCouponTotal = couponTotals(iNull(cbRec.BillingRecordID))
                                 End If
-                                For Each amendmentRow In indexedBillingRecords(iNull(amendmentCbRec.BillingRecordID, 1)).Where(Function(row) row("Used") Is DBNull.Value).OrderBy(Function(row) row("AccountNumber"))
+                                For Each amendmentRow In indexedBillingRecords(iNull(amendmentCbRec.BillingRecordID, 1)).Where(Function(row) row("Used") Is DBNull.Value AndAlso row("AccountNumber") = cbr("AccountNumber")).OrderBy(Function(row) row("AccountNumber"))
                                     If amendmentCbRec.CalcType = 0 Then
                                         amendmentCalAccountTypeAmount = amendmentCbRec.Amount
                                     ElseIf amendmentCbRec.CalcType = -1 Then
