@@ -31,6 +31,7 @@ Public Class CouponJobTests
                                                                  .ConnectionType = AlmeVo.Enums.ConnectionTypes.DirectOnly}.Save(er), er)
             Assert.True(mDB.Data.SetSetting("DefaultQRCodeURL", "https://pay.example/{0}/{1}", er), er)
             CouponDataOfTheChosenRecords()
+            CouponFileOfTheChosenRecords(home)
         Finally
             Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", oldHome)
             IO.Directory.Delete(home, True)
@@ -40,12 +41,7 @@ Public Class CouponJobTests
     Private Sub CouponDataOfTheChosenRecords()
         Dim er As String = ""
         Assert.True(mDB.Data.ExecuteSQL("DELETE FROM ClientCouponSettings; INSERT INTO ClientCouponSettings (ClientID, ClientCouponTypeID, ClientCouponCode) VALUES (1, 1, 'WCH')", er), er)
-        Dim ds As New DataSet
-        Assert.True(mDB.Data.SelectFill("EXEC [GetCouponEligibleClients] 1", "Clients", ds, er), er)
-        Assert.True(mDB.Data.SelectFill("EXEC [GetCouponEligibleBillingRecords]", "BR", ds, er), er)
-        Dim client As DataRow = ds.Tables("Clients").Select("ClientID = 1").Single()
-        Dim records As New ArrayList(ds.Tables("BR").Select("ClientID = 1").Select(Function(r) New SharedObjects.ClientBillingRecord(r, client, 1)).ToList())
-
+        Dim records = ChosenRecords()
         Dim cco As New BelteLin.ClientCouponOutput(1, records, mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, False, Today, Today, 3)
         Dim args As Object() = {records, ""}
         Assert.True(CBool(GetType(BelteLin.ClientCouponOutput).GetMethod("GetCouponData", Any).Invoke(cco, args)), CStr(args(1)))
@@ -55,4 +51,28 @@ Public Class CouponJobTests
         Assert.Equal({"WCH-0001", "WCH-0002", "WCH-0003"}, rows.Select(Function(r) CStr(r("AccountNumber"))).ToArray())
         Assert.All(rows, Sub(r) Assert.Equal("0412", CStr(r("LockboxCode"))))
     End Sub
+
+    ' The run of frmRunCoupons for a client whose coupons are a bank's PAN file (ACH accounts
+    ' included, as the run's question answered Yes): a line for each home with its account number
+    ' (transaction account appended) and the record's amount, in the file named by the bank codes.
+    Private Sub CouponFileOfTheChosenRecords(folder As String)
+        Dim er As String = ""
+        Assert.True(mDB.Data.ExecuteSQL("UPDATE ClientCouponSettings SET ClientCouponTypeID = " & CInt(AlmeVo.Enums.CouponTypes.BankACountBAM08008_009) & ", BACClientCode = '77', BACClientSuffix = '12'", er), er)
+        Dim cco As New BelteLin.ClientCouponOutput(1, ChosenRecords(), mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, False, Today, Today, 3)
+        Dim result = cco.OutputFile("", folder, "", Nothing, True, Today, False).Result
+        Assert.True(result.Item1, result.Item2)
+        Assert.Equal(folder & "\77-12.PAN", result.Item3)
+        Dim lines = IO.File.ReadAllLines(IO.Path.Combine(folder, "77-12.PAN")).Select(Function(l) l.Split(","c)).ToArray()
+        Assert.Equal({"WCH-0001-01", "WCH-0002-01", "WCH-0003-01"}, lines.Select(Function(f) f(1)).ToArray())
+        Assert.All(lines, Sub(f) Assert.Equal({"00770012", "150.00"}, {f(0), f(11)}))
+    End Sub
+
+    Private Function ChosenRecords() As ArrayList
+        Dim er As String = ""
+        Dim ds As New DataSet
+        Assert.True(mDB.Data.SelectFill("EXEC [GetCouponEligibleClients] 1", "Clients", ds, er), er)
+        Assert.True(mDB.Data.SelectFill("EXEC [GetCouponEligibleBillingRecords]", "BR", ds, er), er)
+        Dim client As DataRow = ds.Tables("Clients").Select("ClientID = 1").Single()
+        Return New ArrayList(ds.Tables("BR").Select("ClientID = 1").Select(Function(r) New SharedObjects.ClientBillingRecord(r, client, 1)).ToList())
+    End Function
 End Class
