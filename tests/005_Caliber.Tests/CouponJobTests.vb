@@ -1,8 +1,8 @@
 Imports System.Reflection
 Imports Xunit
 
-' Coupons (frmRunCoupons -> BelteLin.ClientCouponOutput): the coupon data of an association's billing
-' records, on the sample book (record 1 'Quarterly Assessment' bills the three homes of association 1).
+' Coupons (frmRunCoupons -> BelteLin.ClientCouponOutput): the coupon data of an association's billing records and the coupon file
+' made of it, on the sample book (record 1 'Quarterly Assessment' bills the three homes of association 1).
 Public Class CouponJobTests
     Implements IClassFixture(Of LocalDatabase)
 
