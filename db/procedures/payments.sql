@@ -39,7 +39,7 @@ BEGIN
              'loadpaymentsforpositivepayoutput', 'loadpendingachbatches', 'loadpendingachpaymentbatches', 'loadpostinginfobyacctnumandlockboxcode', 'loadprimarypaymentpostingcodeforclient', 'loadrentalgrouprentpostingcodes',
              'loadrentalgrouprentpostingcodesbyclient', 'loadruninterestprocesses', 'loadshallowclients', 'loadtransaction_client', 'loadunappliedpayments', 'loadunitaccountautoapplydebits', 'loadunitaccountautoapplydebitsbyclient',
              'loadunitaccountautoapplydebitsbyunitaccount', 'loadunitaccountpayments', 'loadunitaccountpaymentsbyclient', 'loadunitaccountpaymentsbyclientbyartid', 'loadunitcustomfields', 'loadunittransactionaccountdetailsfromgl',
-             'loadunprocessedlockboxbankbatchesbybankid', 'migratedeposititem', 'mp_getpayments', 'mp_updatepayment', 'payments_ach_batches', 'payments_coupon_rows',
+             'loadunprocessedlockboxbankbatchesbybankid', 'migratedeposititem', 'mp_getpayments', 'mp_updatepayment', 'payments_ach_batches', 
              'payments_delinquency_rows', 'payments_deposit_rows', 'payments_lockbox_codes', 'payments_lockbox_rows', 'payments_open_charges', 'payments_open_debits',
              'payments_open_deposits', 'payments_open_items', 'payments_open_payments', 'payments_owner_name', 'payments_unitaccount_by_number', 'payments_validation_rows',
              'postappliedinterestentry', 'reloaddelinquency', 'reloaddelinquencysummary', 'reopendeposititem', 'report_securitydeposits', 'reports_depositlisting',
@@ -1807,21 +1807,6 @@ LANGUAGE sql AS $$
   WHERE NOT q.Output AND NOT q.IsDeleted ORDER BY q.ClientID, q.UnitAccountID;
 $$;
 
--- 070 ClientCouponOutput: a client's homeowner accounts with their lockbox code and the billing
--- records kept on each account (the client's coupon data).
-CREATE OR REPLACE FUNCTION payments_coupon_rows(p_clientid integer)
-RETURNS TABLE (ClientID integer, ClientName varchar, UnitAccountID integer, AccountNumber varchar, DisplayName varchar, Address1 varchar, City varchar, State varchar,
-               ZipCode varchar, LockboxCode varchar, TAcctID integer, BillingRecordID integer, BRFrequency integer, BRAmount numeric(19,4), BRStartDate timestamp,
-               BREndDate timestamp, IncludeQRCodeStatements boolean)
-LANGUAGE sql AS $$
-  SELECT ua.ClientID, c.ClientName, ua.UnitAccountID, ua.AccountNumber, payments_owner_name(ua.UnitAccountID), u.Address1, u.City, u.State, u.ZipCode,
-         lc.LockboxCode, COALESCE(b.TAcctID, lc.TAcctID), b.BillingRecordID, b.Frequency, b.Amount, b.StartDate, b.EndDate, false
-  FROM UnitAccounts ua JOIN Clients c ON c.ClientID = ua.ClientID LEFT JOIN Units u ON u.UnitID = ua.UnitID
-  LEFT JOIN LATERAL (SELECT x.* FROM payments_lockbox_codes() x WHERE x.ClientID = ua.ClientID ORDER BY x.PostingCodeID LIMIT 1) lc ON true
-  LEFT JOIN BillingRecords b ON b.UnitAccountID = ua.UnitAccountID AND NOT COALESCE(b.IsDeleted, false)
-  WHERE ua.ClientID = p_clientid AND NOT ua.IsDeleted ORDER BY ua.AccountNumber;
-$$;
-
 -- ClientCouponOutput.GetCouponData: "[LoadClientCouponData]" (@BillingRecordIDs, a table input, then @ClientID) -> "CD": for
 -- each billing record listed, a row for each account it bills: the account's own records, and the homes (BillingRecordItems)
 -- of the client's records with their current accounts. Each row carries what the coupon formats print: the owner contact
@@ -1871,15 +1856,18 @@ LANGUAGE sql AS $$
   ORDER BY ua.AccountNumber;
 $$;
 
--- The coupons queued for a client's homeowner accounts (CouponQueueID marks them output after).
-CREATE OR REPLACE FUNCTION LoadClientQueueCouponData(p_clientid integer)
-RETURNS TABLE (CouponQueueID integer, ClientID integer, ClientName varchar, UnitAccountID integer, AccountNumber varchar, DisplayName varchar, Address1 varchar, City varchar,
-               State varchar, ZipCode varchar, LockboxCode varchar, TAcctID integer, BillingRecordID integer, BRFrequency integer, BRAmount numeric(19,4), BRStartDate timestamp,
-               BREndDate timestamp, IncludeQRCodeStatements boolean)
+-- The coupons queued for a client's homeowner accounts (CouponQueueID marks them output after): each queued coupon with its
+-- account's row as the coupon run reads it (LoadClientCouponData over the client's billing records), the queue's own
+-- transaction account, frequency, amount and dates in place of the record's.
+CREATE OR REPLACE VIEW ClientCouponRow AS SELECT * FROM LoadClientCouponData(NULL, NULL) WHERE false;
+CREATE OR REPLACE VIEW ClientQueueCouponRow AS SELECT 0 AS CouponQueueID, r.* FROM ClientCouponRow r;
+CREATE OR REPLACE FUNCTION LoadClientQueueCouponData(p_clientid integer) RETURNS SETOF ClientQueueCouponRow
 LANGUAGE sql AS $$
-  SELECT q.ID, r.ClientID, r.ClientName, r.UnitAccountID, r.AccountNumber, r.DisplayName, r.Address1, r.City, r.State, r.ZipCode, r.LockboxCode, COALESCE(q.TAcctID, r.TAcctID),
-         r.BillingRecordID, q.Frequency, q.Amount, q.StartDate, q.EndDate, r.IncludeQRCodeStatements
-  FROM CouponQueue q JOIN LATERAL (SELECT DISTINCT ON (x.UnitAccountID) x.* FROM payments_coupon_rows(p_clientid) x WHERE x.UnitAccountID = q.UnitAccountID) r ON true
+  SELECT q.ID, (jsonb_populate_record(NULL::ClientCouponRow, to_jsonb(r) || jsonb_build_object('tacctid', COALESCE(q.TAcctID, r.TAcctID),
+         'brfrequency', q.Frequency, 'bramount', q.Amount, 'brstartdate', q.StartDate, 'brenddate', q.EndDate))).*
+  FROM CouponQueue q
+  JOIN LATERAL (SELECT DISTINCT ON (x.UnitAccountID) x.* FROM LoadClientCouponData(ARRAY(SELECT b.BillingRecordID FROM BillingRecords b WHERE b.ClientID = p_clientid), p_clientid) x
+                WHERE x.UnitAccountID = q.UnitAccountID) r ON true
   WHERE q.ClientID = p_clientid AND NOT q.Output AND NOT q.IsDeleted AND r.LockboxCode IS NOT NULL
   ORDER BY r.AccountNumber;
 $$;

@@ -32,6 +32,7 @@ Public Class CouponJobTests
             Assert.True(mDB.Data.SetSetting("DefaultQRCodeURL", "https://pay.example/{0}/{1}", er), er)
             CouponDataOfTheChosenRecords()
             CouponFileOfTheChosenRecords(home)
+            CouponFileOfTheQueuedCoupons(home)
         Finally
             Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", oldHome)
             IO.Directory.Delete(home, True)
@@ -65,6 +66,21 @@ Public Class CouponJobTests
         Dim lines = IO.File.ReadAllLines(IO.Path.Combine(folder, "77-12.PAN")).Select(Function(l) l.Split(","c)).ToArray()
         Assert.Equal({"WCH-0001-01", "WCH-0002-01", "WCH-0003-01"}, lines.Select(Function(f) f(1)).ToArray())
         Assert.All(lines, Sub(f) Assert.Equal({"00770012", "150.00"}, {f(0), f(11)}))
+    End Sub
+
+    ' The output of queued coupons (the coupon run's queued mode): only the queued account gets a line.
+    Private Sub CouponFileOfTheQueuedCoupons(folder As String)
+        Dim er As String = ""
+        Dim records = ChosenRecords()
+        Dim br = CType(records(0), SharedObjects.ClientBillingRecord)
+        Dim queued As New BelteLin.QueuedCoupon With {.ClientID = 1, .UnitAccountID = 2, .TAcctID = br.TAcctID, .Frequency = br.Frequency,
+                                                      .StartDate = br.StartDate, .EndDate = br.EndDate, .Amount = 75D, .CouponDate = Today}
+        Assert.True(queued.Save(er), er)
+        IO.File.Delete(IO.Path.Combine(folder, "77-12.PAN"))
+        Dim result = New BelteLin.ClientCouponOutput(1, records, mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, False, Today, Today, 3).OutputFile("", folder, "", Nothing, True, Today, True).Result
+        Assert.True(result.Item1, result.Item2)
+        Dim lines = IO.File.ReadAllLines(IO.Path.Combine(folder, "77-12.PAN")).Select(Function(l) l.Split(","c)).ToArray()
+        Assert.Equal({"WCH-0002-01"}, lines.Select(Function(f) f(1)).ToArray())
     End Sub
 
     Private Function ChosenRecords() As ArrayList
