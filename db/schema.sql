@@ -5806,3 +5806,7 @@ CREATE TABLE IF NOT EXISTS GroupLockboxSettings (
   TAcctID integer NOT NULL DEFAULT 0,
   IsDeleted boolean NOT NULL DEFAULT false
 );
+
+-- 074 PrintEngine's letters to homeowner contacts join "NextDuesAmount n ON ua.UnitAccountID = n.UnitAccountID": each
+-- homeowner account's next dues amount.
+CREATE OR REPLACE VIEW NextDuesAmount AS SELECT ua.UnitAccountID, coalesce(ua.NextDuesAmount, 0) AS NextDuesAmount FROM UnitAccounts ua;
