@@ -640,3 +640,11 @@ INSERT INTO Invoices (ClientID, PayeeType, PayeeID, InvoiceNumber, InvoiceDate, 
 VALUES (1, 14, 1, 'GL-1002', '2026-02-01', '2026-03-03', '2026-02-01', 300, 4, 1, 1, 1, true, '2026-02-02', true, '2026-02-03', true, '2026-02-03', 1);
 INSERT INTO InvoiceLineItems (InvoiceID, PostingDate, Description, Quantity, UnitPrice, Amount, ExpenseGLAccountID, CostCenterID)
 SELECT InvoiceID, '2026-02-01', 'February grounds maintenance', 1, 300, 300, 8, 1 FROM Invoices WHERE InvoiceNumber = 'GL-1002';
+
+-- Letters to homeowner contacts (PrintEngine.PreparePrintJob_Miscellaneous): the homeowner field codes' sources in
+-- the contacts query (cn the contact, u its home, ua its account), and each association's detail row, as ClientCloner's
+-- copy of a client makes it (the query joins ClientDetails cd).
+INSERT INTO ClientDetails (ClientID) SELECT c.ClientID FROM Clients c WHERE NOT EXISTS (SELECT 1 FROM ClientDetails d WHERE d.ClientID = c.ClientID);
+UPDATE FieldCodes SET Source = 'cn.FirstName + '' '' + cn.LastName' WHERE Code = '[OwnerName]';
+UPDATE FieldCodes SET Source = 'u.Address1' WHERE Code = '[UnitAddress]';
+UPDATE FieldCodes SET Source = 'ua.AccountNumber' WHERE Code = '[AccountNumber]';

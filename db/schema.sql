@@ -3178,7 +3178,8 @@ CREATE TABLE IF NOT EXISTS CaliberWebProviderFields (
 -- A client's logo (Client.ClientLogo reads ClientDetails.ClientLogo through DownloadObject).
 CREATE TABLE IF NOT EXISTS ClientDetails (
   ClientID integer PRIMARY KEY,
-  ClientLogo bytea
+  ClientLogo bytea,
+  IsDeleted boolean NOT NULL DEFAULT false
 );
 
 -- The company's e-mail settings, stored whole (GlobalEmailSettings: ID, SettingBlob).
@@ -5810,3 +5811,7 @@ CREATE TABLE IF NOT EXISTS GroupLockboxSettings (
 -- 074 PrintEngine's letters to homeowner contacts join "NextDuesAmount n ON ua.UnitAccountID = n.UnitAccountID": each
 -- homeowner account's next dues amount.
 CREATE OR REPLACE VIEW NextDuesAmount AS SELECT ua.UnitAccountID, coalesce(ua.NextDuesAmount, 0) AS NextDuesAmount FROM UnitAccounts ua;
+
+-- T-SQL's LEN of a number counts its characters (the print engine's letters to homeowner contacts take the LEN of the
+-- association's default TAcctID; the stand-in sends LEN as length).
+CREATE OR REPLACE FUNCTION length(integer) RETURNS integer LANGUAGE sql IMMUTABLE AS 'SELECT length($1::text)';
