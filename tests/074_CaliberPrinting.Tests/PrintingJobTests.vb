@@ -50,4 +50,24 @@ Public Class PrintingJobTests
         Assert.Equal("maria.lopez@example.com", managerEmail)
         Assert.Equal("Willow Creek HOA", clientName)
     End Sub
+
+    ' Letters to homeowners: a saved letter printed for a homeowner contact, as the send-letter form prepares
+    ' and generates it, carries that homeowner's name, account and home address.
+    <Fact>
+    Public Sub AHomeownerLetter_MergesTheContactsFields()
+        Dim er As String = ""
+        Dim t As New Common_Objects.Template(SharedObjects.Globals.gUsr) With {
+            .Name = "Homeowner letter", .FileName = "letter-" & Guid.NewGuid.ToString("N") & ".rtf", .IsRTF = True,
+            .RTF = "{\rtf1\ansi Dear [OwnerName], account [AccountNumber] at [UnitAddress]\par}"}
+        Assert.True(t.SaveRTFToTemplatesFolder(er), er)
+        Assert.True(t.Save(er), er)
+
+        Dim pe As New PrintEngine
+        Dim r As New Common_Objects.PrintRecipient With {.RecipientType = ObjectTypes.Contact, .RecipientID = 1, .ClientID = 1, .TemplateID = t.TemplateID,
+                                                        .ContextType = PrintContextTypes.PrintFromMiscellaneous, .DeliveryMethod = DeliveryMethods.Mail}
+        Assert.True(pe.PreparePrintJob_Miscellaneous(New List(Of Common_Objects.PrintRecipient) From {r}, True, False, False))
+        Assert.True(pe.GenerateMiscellaneousDocuments(Nothing))
+        Dim text As String = File.ReadAllText(pe.Documents.Single().FilePathRTF)
+        Assert.Contains("Dear James Carter, account WCH-0001 at 12 Willow Ln", text)
+    End Sub
 End Class
