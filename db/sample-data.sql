@@ -571,11 +571,11 @@ INSERT INTO FieldCodes (FieldCodeType, Code, Label, Description, Editable, Repor
 -- Sample rows for the shell group's later jobs: the field codes the template editors list and the
 -- demo data form edits, each with its demo value. Loading again sets the same rows.
 DELETE FROM FieldCodes WHERE Code IN ('[OwnerName]', '[UnitAddress]', '[AccountNumber]', '[ViolationDate]');
-INSERT INTO FieldCodes (FieldCodeType, Code, Label, Description, DemoData, Violation, WorkOrder, Statement, Delinquency, Architectural, Miscellaneous) VALUES
-  (0, '[OwnerName]', 'Owner Name', 'The primary owner''s name', 'James Carter', true, true, true, true, true, true),
-  (0, '[UnitAddress]', 'Unit Address', 'The home''s street address', '12 Willow Ln', true, true, true, true, true, true),
-  (0, '[AccountNumber]', 'Account Number', 'The homeowner account number', 'WCH-0001', false, false, true, true, false, true),
-  (0, '[ViolationDate]', 'Violation Date', 'The date the violation was observed', '01/15/2026', true, false, false, false, false, false);
+INSERT INTO FieldCodes (FieldCodeType, Code, Label, Description, DemoData, Violation, WorkOrder, Statement, Delinquency, Architectural, Miscellaneous, Source) VALUES
+  (0, '[OwnerName]', 'Owner Name', 'The primary owner''s name', 'James Carter', true, true, true, true, true, true, 'cn.FirstName + '' '' + cn.LastName'),
+  (0, '[UnitAddress]', 'Unit Address', 'The home''s street address', '12 Willow Ln', true, true, true, true, true, true, 'u.Address1'),
+  (0, '[AccountNumber]', 'Account Number', 'The homeowner account number', 'WCH-0001', false, false, true, true, false, true, 'ua.AccountNumber'),
+  (0, '[ViolationDate]', 'Violation Date', 'The date the violation was observed', '01/15/2026', true, false, false, false, false, false, NULL);
 
 -- The columns a custom file format (bank validation, coupon, statement files) may hold.
 TRUNCATE CustomFileColumns, CustomFileColumnSettings RESTART IDENTITY;
@@ -641,10 +641,7 @@ VALUES (1, 14, 1, 'GL-1002', '2026-02-01', '2026-03-03', '2026-02-01', 300, 4, 1
 INSERT INTO InvoiceLineItems (InvoiceID, PostingDate, Description, Quantity, UnitPrice, Amount, ExpenseGLAccountID, CostCenterID)
 SELECT InvoiceID, '2026-02-01', 'February grounds maintenance', 1, 300, 300, 8, 1 FROM Invoices WHERE InvoiceNumber = 'GL-1002';
 
--- Letters to homeowner contacts (PrintEngine.PreparePrintJob_Miscellaneous): the homeowner field codes' sources in
--- the contacts query (cn the contact, u its home, ua its account), and each association's detail row, as ClientCloner's
--- copy of a client makes it (the query joins ClientDetails cd).
+-- Letters to homeowner contacts (PrintEngine.PreparePrintJob_Miscellaneous): each association's detail row, as
+-- ClientCloner's copy of a client makes it (the contacts query joins ClientDetails cd; the homeowner field codes'
+-- sources above name its cn the contact, u its home, ua its account).
 INSERT INTO ClientDetails (ClientID) SELECT c.ClientID FROM Clients c WHERE NOT EXISTS (SELECT 1 FROM ClientDetails d WHERE d.ClientID = c.ClientID);
-UPDATE FieldCodes SET Source = 'cn.FirstName + '' '' + cn.LastName' WHERE Code = '[OwnerName]';
-UPDATE FieldCodes SET Source = 'u.Address1' WHERE Code = '[UnitAddress]';
-UPDATE FieldCodes SET Source = 'ua.AccountNumber' WHERE Code = '[AccountNumber]';
