@@ -12,7 +12,7 @@ using System.Data.OleDb;
 
 namespace System.Data.SqlClient
 {
-    public sealed class SqlConnection : DbConnection, ICloneable
+    public sealed class SqlConnection : DbConnection
     {
         internal readonly OleDbConnection Inner = new OleDbConnection();
         private string _connectionString = "";
@@ -40,11 +40,10 @@ namespace System.Data.SqlClient
         protected override DbTransaction BeginDbTransaction(IsolationLevel isolationLevel) => Inner.BeginTransaction(isolationLevel);
         public new SqlCommand CreateCommand() => new SqlCommand("", this);
         protected override DbCommand CreateDbCommand() => CreateCommand();
-        object ICloneable.Clone() => new SqlConnection(_connectionString);
         protected override void Dispose(bool disposing) { if (disposing) Inner.Dispose(); base.Dispose(disposing); }
     }
 
-    public sealed class SqlCommand : DbCommand, ICloneable
+    public sealed class SqlCommand : DbCommand
     {
         public SqlCommand() { }
         public SqlCommand(string cmdText) { CommandText = cmdText; }
@@ -78,13 +77,6 @@ namespace System.Data.SqlClient
             return Xml.XmlReader.Create(new IO.StringReader(sb.ToString()));
         }
 
-        object ICloneable.Clone()
-        {
-            var c = new SqlCommand(CommandText, Connection) { CommandTimeout = CommandTimeout, CommandType = CommandType };
-            foreach (SqlParameter p in Parameters) c.Parameters.Add((SqlParameter)((ICloneable)p).Clone());
-            return c;
-        }
-
         private T Run<T>(Func<OleDbCommand, T> work)
         {
             var cmd = new OleDbCommand(CommandText, Connection?.Inner, DbTransaction as OleDbTransaction) { CommandType = CommandType, CommandTimeout = CommandTimeout };
@@ -106,7 +98,7 @@ namespace System.Data.SqlClient
         }
     }
 
-    public sealed class SqlParameter : DbParameter, ICloneable
+    public sealed class SqlParameter : DbParameter
     {
         private SqlDbType? _type;
         private string _name = "";
@@ -141,7 +133,6 @@ namespace System.Data.SqlClient
 
         public override void ResetDbType() => _type = null;
         public override string ToString() => ParameterName;
-        object ICloneable.Clone() => MemberwiseClone();
 
         private static readonly Dictionary<SqlDbType, DbType> Types = new Dictionary<SqlDbType, DbType>
         {
@@ -180,8 +171,6 @@ namespace System.Data.SqlClient
 
         public SqlParameter Add(SqlParameter value) { _items.Add(value ?? throw new ArgumentNullException(nameof(value))); return value; }
         public override int Add(object value) { Add((SqlParameter)value); return _items.Count - 1; }
-        public SqlParameter Add(string parameterName, SqlDbType sqlDbType) => Add(new SqlParameter(parameterName, sqlDbType));
-        public SqlParameter AddWithValue(string parameterName, object value) => Add(new SqlParameter(parameterName, value));
         public void AddRange(SqlParameter[] values) { foreach (var p in values) Add(p); }
         public override void AddRange(Array values) { foreach (var p in values) Add(p); }
 
@@ -211,12 +200,11 @@ namespace System.Data.SqlClient
         }
     }
 
-    public sealed class SqlDataAdapter : DbDataAdapter, IDbDataAdapter, ICloneable
+    public sealed class SqlDataAdapter : DbDataAdapter, IDbDataAdapter
     {
         public SqlDataAdapter() { }
         public SqlDataAdapter(SqlCommand selectCommand) { SelectCommand = selectCommand; }
         public SqlDataAdapter(string selectCommandText, SqlConnection selectConnection) : this(new SqlCommand(selectCommandText, selectConnection)) { }
-        private SqlDataAdapter(SqlDataAdapter from) : base(from) { }
 
         public new SqlCommand SelectCommand { get; set; }
         public new SqlCommand InsertCommand { get; set; }
@@ -227,8 +215,6 @@ namespace System.Data.SqlClient
         IDbCommand IDbDataAdapter.InsertCommand { get => InsertCommand; set => InsertCommand = (SqlCommand)value; }
         IDbCommand IDbDataAdapter.UpdateCommand { get => UpdateCommand; set => UpdateCommand = (SqlCommand)value; }
         IDbCommand IDbDataAdapter.DeleteCommand { get => DeleteCommand; set => DeleteCommand = (SqlCommand)value; }
-
-        object ICloneable.Clone() => new SqlDataAdapter(this);
     }
 
     /// <summary>Writes an adapter's insert, update and delete commands from its select (DbCommandBuilder's work), with @name parameters.</summary>
