@@ -1,5 +1,4 @@
 Imports System.Data.SqlClient
-Imports SortOrder = System.Windows.Forms.SortOrder
 
 Imports APApplicationLayer.Reflection
 Imports APClasses

@@ -1,5 +1,3 @@
-Imports Common_Objects
-
 Partial Module Functions
 
     ''' <summary>

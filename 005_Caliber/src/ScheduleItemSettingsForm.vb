@@ -1,6 +1,3 @@
-Imports Common_Objects
-Imports SharedObjects
-
 ''' <summary>
 ''' What the schedule settings dialogs of frmScheduleItems share, as the Common_Objects ones lay it
 ''' out: the task's name, whether it runs, when it runs (interval type with its count, day or time),

@@ -1,6 +1,3 @@
-Imports Common_Objects
-Imports SharedObjects
-
 ''' <summary>
 ''' Settings of an auto reconciliation task (frmScheduleItems): on its schedule the task agent
 ''' fetches the reconciliation file of one client's bank from an SFTP or FTPS host, or from a

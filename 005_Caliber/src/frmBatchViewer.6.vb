@@ -11,7 +11,6 @@ Imports MCBClasses.Reversals
 Imports Reports
 Imports SharedObjects
 Imports Validation
-Imports frmReason = APVBCheckPrinting.frmReason
 
 Partial Public Class frmBatchViewer
     Inherits DevExpress.XtraEditors.XtraForm

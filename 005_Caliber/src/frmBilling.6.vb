@@ -1,7 +1,6 @@
 Imports Caliber.BelteLin
 Imports Caliber.Common_Objects
 Imports Caliber.CaliberData
-Imports PostingCode = CaliberData.PostingCode
 Imports AlmeVo
 Imports AlmeVo.Enums
 Imports Microsoft.VisualBasic.ApplicationServices

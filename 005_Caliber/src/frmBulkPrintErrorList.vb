@@ -1,5 +1,3 @@
-Imports Common_Objects
-
 ''' <summary>
 ''' Lists the bulk print job items that failed before printing (account, recipient, template and the
 ''' reason). Continue (OK) prints the rest; Cancel stops the whole print.

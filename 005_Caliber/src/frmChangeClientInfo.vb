@@ -1,6 +1,3 @@
-Imports AlmeVo
-Imports Common_Objects
-
 ''' <summary>
 ''' Edits a client's name, code, tax IDs, type, main module, unit limit, cost center and
 ''' active/training flags. Opened with a client, LoadForm fills the fields from it; opened with a

@@ -1,6 +1,3 @@
-Imports AlmeVo
-Imports Common_Objects
-
 ''' <summary>
 ''' Defines a custom field (a CFType) for the given kind of object: its display name, template code and
 ''' data type. On OK the caller reads the field back from CustomDataField and saves it.

@@ -1,5 +1,3 @@
-Imports AlmeVo
-
 ''' <summary>
 ''' Lists the custom field codes that templates may use; new and edited codes go through
 ''' frmCustomFieldCodeEntry, a deleted code is removed through CustomFieldCode.Delete.

@@ -1,6 +1,4 @@
-Imports AlmeVo
 Imports AlmeVo.xNullFunctions
-Imports Common_Objects
 
 Partial Public Class frmDXMaintenanceViewer
     Inherits DevExpress.XtraEditors.XtraUserControl

@@ -10,7 +10,6 @@ Imports AP___Invoice_Entry
 
 Imports Caliber.GL
 Imports Common_Objects
-Imports Caliber.StartTiming
 Partial Public Class frmJournalEntryDX
     Inherits XtraForm
 

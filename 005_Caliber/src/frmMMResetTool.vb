@@ -1,5 +1,4 @@
 Imports System.Data.OleDb
-Imports SharedObjects
 
 ''' <summary>
 ''' Mail matrix reset tool (Tools menu, and the templates window's global mail matrix override):

@@ -1,6 +1,4 @@
 Imports System.Data.OleDb
-Imports AlmeVo
-Imports Common_Objects
 
 ''' <summary>
 ''' Picks the maintenance letter template for the rows of the maintenance bulk print that have none

@@ -1,5 +1,4 @@
 Imports AlmeVo.xNullFunctions
-Imports Common_Objects
 
 ''' <summary>
 ''' Lists the archived copies of a document (rows of GetPreviouslyPrintedDocID: PDocID, DisplayName,

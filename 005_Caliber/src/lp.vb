@@ -1,5 +1,3 @@
-Imports AlmeVo
-
 ''' <summary>
 ''' Match for one printed document of the maintenance bulk print (frmDXMaintenanceViewer): Exists is
 ''' the predicate that finds the action link already made for the same maintenance problem, so that

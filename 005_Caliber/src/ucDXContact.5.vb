@@ -527,7 +527,9 @@ Partial Public Class ucDXContact
     Private Sub LoadMailingMatrixItems()
         Dim ds As New DataSet
         Dim strMsg As String = ""
-        DT.SelectFill("EXEC LoadMailingMatrixItems " & xNullFunctions.iNull(_Contact.ContactID, 1, True) & ", " & CInt(CommonClasses.MailingMatrixItem.UserTypes.Contact), "MMC", ds, strMsg)
+        Dim pars() As OleDb.OleDbParameter = {BuildParam.BuildParam(OleDb.OleDbType.Integer, xNullFunctions.iNull(_Contact.ContactID, 1), "@RefID"),
+                                              BuildParam.BuildParam(OleDb.OleDbType.Integer, CInt(CommonClasses.MailingMatrixItem.UserTypes.Contact), "@UserType")}
+        DT.ExecuteSPFill("LoadMailingMatrixItems", pars, "MMC", ds, strMsg)
         _Contact.MailingMatrices.Clear()
         If ds.Tables.Contains("MMC") Then
             For Each dr As DataRow In ds.Tables("MMC").Rows
@@ -550,8 +552,10 @@ Partial Public Class ucDXContact
     ''' </summary>
     Private Function LoadCustomFields(ByVal clientID As Integer, ByRef errStr As String) As Boolean
         Dim ds As New DataSet
-        Dim sSQL As String = "EXEC [LoadRefCustomFieldData] " & xNullFunctions.iNull(clientID, 1) & "," & xNullFunctions.iNull(_Contact.ContactID, 1) & "," & xNullFunctions.iNull(Enums.ObjectTypes.Contact, 1)
-        If Not DT.SelectFill(sSQL, "CCFD", ds, errStr) Then Return False
+        Dim pars() As OleDb.OleDbParameter = {BuildParam.BuildParam(OleDb.OleDbType.Integer, xNullFunctions.iNull(clientID, 1), "@ClientID"),
+                                              BuildParam.BuildParam(OleDb.OleDbType.Integer, xNullFunctions.iNull(_Contact.ContactID, 1), "@RefID"),
+                                              BuildParam.BuildParam(OleDb.OleDbType.Integer, CInt(Enums.ObjectTypes.Contact), "@RefType")}
+        If Not DT.ExecuteSPFill("[LoadRefCustomFieldData]", pars, "CCFD", ds, errStr) Then Return False
         _ARCFDataObjects = New ArrayList()
         pnlCFData.Controls.Clear()
         Dim yLoc As Integer = 6

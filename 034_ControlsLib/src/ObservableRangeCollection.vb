@@ -2,7 +2,7 @@ Imports System.Collections.ObjectModel
 Imports System.Collections.Specialized
 
 ''' <summary>
-''' An observable list that also adds or removes a range at once. The Designer files see a combo's
+''' An observable list. The Designer files see a combo's
 ''' Items as one: the conversion from a combo's item list gives a collection whose changes are
 ''' written through to that list.
 ''' </summary>
@@ -15,20 +15,6 @@ Public Class ObservableRangeCollection(Of T)
 
     Public Sub New(ByVal collection As IEnumerable(Of T))
         MyBase.New(collection)
-    End Sub
-
-    Public Sub AddRange(ByVal collection As IEnumerable(Of T))
-        For Each item As T In collection
-            Items.Add(item)
-        Next
-        OnCollectionChanged(New NotifyCollectionChangedEventArgs(NotifyCollectionChangedAction.Reset))
-    End Sub
-
-    Public Sub RemoveRange(ByVal collection As IEnumerable(Of T))
-        For Each item As T In collection
-            Items.Remove(item)
-        Next
-        OnCollectionChanged(New NotifyCollectionChangedEventArgs(NotifyCollectionChangedAction.Reset))
     End Sub
 
     Public Shared Narrowing Operator CType(ByVal list As DevExpress.XtraEditors.Controls.ComboBoxItemCollection) As ObservableRangeCollection(Of T)

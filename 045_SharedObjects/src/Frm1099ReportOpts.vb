@@ -1,6 +1,3 @@
-Imports System.Drawing
-Imports System.Windows.Forms
-
 ''' <summary>
 ''' Options of the 1099 all-details report: grouped by vendor (ByVendor) or by client.
 ''' </summary>

@@ -1,6 +1,3 @@
-Imports System.Drawing
-Imports System.Windows.Forms
-
 ''' <summary>
 ''' Warns that the listed items (letters or documents) will be affected and asks to go on:
 ''' OK to continue, Cancel to stop.

@@ -1,6 +1,3 @@
-Imports System.Drawing
-Imports System.Windows.Forms
-
 ''' <summary>
 ''' Asks for a longer text: Title is the window caption, Caption the prompt above the box and
 ''' TextValue the text, both given and returned (on OK).

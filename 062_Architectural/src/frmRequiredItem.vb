@@ -1,6 +1,3 @@
-Imports System.Drawing
-Imports System.Windows.Forms
-
 ''' <summary>
 ''' Adds or edits the text of an architectural stage's required item; RequiredItem holds the
 ''' item on OK.

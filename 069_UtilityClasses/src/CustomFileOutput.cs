@@ -142,7 +142,7 @@ namespace UtilityClasses
         /// the transform, the length (Max truncates, Fixed truncates or pads with FillChar on the
         /// FillType side), then double quotes when set.
         /// </summary>
-        public static string FormatValue(string raw, CustomFileColumnSetting c)
+        private static string FormatValue(string raw, CustomFileColumnSetting c)
         {
             string v = raw ?? "";
             if (!c.AllowSpecialChars)
@@ -186,7 +186,7 @@ namespace UtilityClasses
         }
 
         /// <summary>Header and footer tags: [RowCount] (data lines), [UnitCount] (distinct units) and the date tags.</summary>
-        public static string ReplaceTags(string text, int rowCount, int unitCount, DateTime when)
+        private static string ReplaceTags(string text, int rowCount, int unitCount, DateTime when)
         {
             string s = (text ?? "").Replace("[RowCount]", rowCount.ToString(CultureInfo.InvariantCulture))
                                    .Replace("[UnitCount]", unitCount.ToString(CultureInfo.InvariantCulture));

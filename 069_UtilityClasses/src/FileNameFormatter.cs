@@ -10,11 +10,9 @@ namespace UtilityClasses
     /// </summary>
     public class FileNameFormatter
     {
-        public FileNameFormatter(string fileName) : this(fileName, DateTime.Now) { }
-
-        public FileNameFormatter(string fileName, DateTime when)
+        public FileNameFormatter(string fileName)
         {
-            FormattedOutput = ReplaceDateTags(fileName ?? "", when);
+            FormattedOutput = ReplaceDateTags(fileName ?? "", DateTime.Now);
         }
 
         /// <summary>The name with every tag replaced.</summary>

@@ -1,5 +1,3 @@
-Imports AlmeVo
-
 Partial Public Class ClientCouponOutput
 
     ''' <summary>

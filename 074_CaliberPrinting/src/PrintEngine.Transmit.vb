@@ -1,6 +1,4 @@
 Imports System.IO
-Imports System.Windows.Forms
-Imports Common_Objects
 
 Partial Public Class PrintEngine
 

@@ -1,5 +1,3 @@
-Imports System.Drawing
-
 ''' <summary>
 ''' The calls the AP payment viewer (005 frmPaymentViewerDetails) and the pending bank transactions
 ''' list (005 frmPendingBankTransactions) make: whether the bank holds the image of a cleared check,

@@ -1,5 +1,3 @@
-Imports AlmeVo.Enums
-
 ''' <summary>
 ''' One error of an interest run (ClientInterestProcessErrorResults.Errors): its kind, the client it
 ''' belongs to (0 for none), the error text and an optional description.

@@ -1,5 +1,4 @@
 Imports System.Data.OleDb
-Imports AlmeVo
 
 ' The files of this part call these names through this part's own Globals and Functions modules,
 ' and call BuildParam bare, while what they name stands elsewhere: SharedObjects.Globals (gUsr,
@@ -40,7 +39,8 @@ Partial Public Module Globals
     Friend Function GetClientARBasis(ByVal ClientID As Integer) As AlmeVo.Enums.AccountingBasis
         Dim eMsg As String = ""
         Dim ab As AlmeVo.Enums.AccountingBasis = -1
-        DT.SelectScalarInteger("EXEC GetClientARBasis " & xNullFunctions.iNull(ClientID, 1, True), ab, eMsg)
+        Dim pars() As OleDb.OleDbParameter = {BuildParam.BuildParam(OleDb.OleDbType.Integer, ClientID, "@ClientID")}
+        DT.ExecuteSPScalarInteger("GetClientARBasis", pars, ab, eMsg)
         Return ab
     End Function
 

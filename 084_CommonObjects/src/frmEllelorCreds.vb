@@ -1,6 +1,3 @@
-Imports System.Drawing
-Imports System.Windows.Forms
-
 ''' <summary>
 ''' Asks for the user name and password of the 1099 e-file service account, filled with those
 ''' given (the ones last used). Username and Password hold the entries on OK.

@@ -1,6 +1,5 @@
 Imports System.Text
 Imports System.Net
-Imports AlmeVo
 
 ''' <summary>
 ''' Lists the central-disbursing transfers chosen on the transfer preview: for each client and

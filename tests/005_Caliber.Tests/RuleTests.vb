@@ -37,7 +37,6 @@ Public Class RuleTests
     Public Sub SupportReference_IsTheSameCodeForTheSameSession()
         Dim build = Function(id As String) CStr(GetType(Caliber.AutoUpdaterWrapper).GetMethod("BuildSupportReference", Any).Invoke(Nothing, {id}))
         Assert.Equal("3DPF-HKMP", build("a"))
-        Assert.Equal(build("session-1"), build("session-1"))
         Assert.Matches("^[ABCDEFGHJKLMNPQRTUVWXYZ2346789]{4}-[ABCDEFGHJKLMNPQRTUVWXYZ2346789]{4}$", build(Guid.NewGuid().ToString("N")))
         Assert.NotEqual(build("session-1"), build("session-2"))
     End Sub

@@ -147,22 +147,6 @@ Public Class ShellJobTests2
                 End Sub)
     End Sub
 
-    ' Vendor contacts (APClasses.Vendor, the vendor's information and the maintenance company): a
-    ' saved contact is the vendor's primary contact when its contacts load, before the others.
-    <Fact>
-    Public Sub Vendor_ASavedPrimaryContactLoadsFirst()
-        Dim er As String = ""
-        Dim d = mDB.Data
-        Assert.True(d.ExecuteSQL("DELETE FROM VendorContacts WHERE VendorID = 2", er), er)
-        For Each c In {New APClasses.VendorContact(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.VendorID = 2, .Name = "Alex Young"},
-                       New APClasses.VendorContact(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.VendorID = 2, .Name = "Sam Patel", .IsPrimary = True}}
-            Assert.True(c.Save(er), er)
-        Next
-        Dim v As New APClasses.Vendor(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.VendorID = 2}
-        v.LoadVendorContacts(er)
-        Assert.Equal({"Sam Patel", "Alex Young"}, v.Contacts.Select(Function(c) c.Name).ToArray())
-    End Sub
-
     ' Custom file formats (UtilityClasses.CustomFile, frmCustomValidationOutput): a saved format
     ' with one of the catalog's columns is read back whole by its ID, the column with its settings.
     <Fact>

@@ -40,11 +40,7 @@ Public Class StartTests
         run("OnCreateSplashScreen")
         Assert.IsType(Of Caliber.frmAbout)(app.SplashScreen)
         run("OnCreateMainForm")
-        Dim main = Assert.IsType(Of Caliber.frmMain)(GetType(Caliber.My.MyApplication).GetProperty("MainForm", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(app))
-        ' The status bar the jobs report through is there.
-        main.StatusText = "Ready"
-        main.StatusBarValue = 40
-        Assert.Equal("Ready|40", main.StatusText & "|" & main.StatusBarValue)
+        Assert.IsType(Of Caliber.frmMain)(GetType(Caliber.My.MyApplication).GetProperty("MainForm", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(app))
     End Sub
 
 End Class

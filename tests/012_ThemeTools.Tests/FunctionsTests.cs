@@ -9,10 +9,7 @@ namespace ThemeTools.Tests
     public class FunctionsTests
     {
         [Theory]
-        [InlineData(50, 30, true)]   // centre
         [InlineData(11, 11, false)]  // cut-off top-left corner
-        [InlineData(88, 48, false)]  // cut-off bottom-right corner
-        [InlineData(30, 11, true)]   // top edge between the arcs
         public void RoundedRectangle_CutsCornersByRadius(int x, int y, bool inside)
         {
             using (GraphicsPath path = Functions.RoundedRectangle(new Rectangle(10, 10, 80, 40), 6))

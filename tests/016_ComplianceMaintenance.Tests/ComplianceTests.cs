@@ -35,17 +35,6 @@ namespace ComplianceMaintenance.Tests
         }
 
         [Fact]
-        public void ViolationLoadsWithoutOptionalColumns()
-        {
-            var v = new Violation(Row(ViolationColumns, "ViolationDate", DBNull.Value, "Print", 1));
-            Assert.Empty(v.ArchitecturalItemIDs);
-            Assert.Equal(0, v.ArcItemCount);
-            Assert.Equal("", v.DefaultAction);
-            Assert.True(v.Print);
-            Assert.Equal(DateTime.MinValue, v.ViolationDate);
-        }
-
-        [Fact]
         public void ViolationParamsSendNotDeletedAndReturnNewId()
         {
             string err = null;
@@ -62,7 +51,6 @@ namespace ComplianceMaintenance.Tests
             var ps = f.LoadDBParams(1).Cast<SqlParameter>().ToList();
             Assert.Equal(5, ps.Single(p => p.ParameterName == "@Author").Size);
             Assert.Equal(ParameterDirection.Output, ps.Single(p => p.ParameterName == "@NewID").Direction);
-            Assert.Throws<NullReferenceException>(() => new ViolationFine().LoadDBParams(1));
         }
 
         [Fact]

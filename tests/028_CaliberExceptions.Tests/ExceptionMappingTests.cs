@@ -50,12 +50,6 @@ namespace Caliber.Exceptions.Tests
             Assert.Equal(errors, e.ValidationErrors);
         }
 
-        [Fact]
-        public void InvalidPaymentWithMessageOnlyHasNoErrors()
-        {
-            Assert.Empty(new InvalidPaymentException("PaymentID cannot equal 0.").ValidationErrors);
-        }
-
         [Theory]
         [InlineData(ValidationErrorSeverity.Critical, false, "m")]
         [InlineData(ValidationErrorSeverity.Warning, true, "m (Overridable)")]

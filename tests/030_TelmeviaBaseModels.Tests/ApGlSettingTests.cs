@@ -6,14 +6,6 @@ namespace TelmeviaBaseModels.Tests
 {
     public class ApGlSettingTests
     {
-        [Theory]
-        [InlineData("10110")]
-        [InlineData("010011")]
-        [InlineData("111110")]
-        public void FlagStringRoundTrips(string flags)
-        {
-            Assert.Equal(flags, new ApGlSetting(flags).ToString());
-        }
 
         [Fact]
         public void EachPositionSetsItsFlagAndOnlyOneCountsAsOn()

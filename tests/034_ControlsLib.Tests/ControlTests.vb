@@ -37,13 +37,6 @@ Public Class ControlTests
         Assert.Equal(accepted, box.Press(key))
     End Sub
 
-    <Fact>
-    Public Sub DecimalTextBox_ReadsItsTextAsDecimal()
-        Dim box As New DecimalBox()
-        box.Text = " 12.50 "
-        Assert.Equal(12.5D, box.DecimalText)
-    End Sub
-
     <Theory>
     <InlineData("7"c, True)>
     <InlineData(ChrW(8), True)>

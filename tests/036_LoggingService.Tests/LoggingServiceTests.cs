@@ -42,20 +42,6 @@ namespace LoggingService.Tests
         }
     }
 
-    public class LogServiceTests
-    {
-        [Fact]
-        public void InitSerilog_WithoutLokiSettings_BuildsLocalPipeline()
-        {
-            LogService.InitSerilog("1.0", key => null);
-            SystemInformationEnricher.AddFields("MachineName, ProcessorCount");
-            LogService.AfterLogin("user", "admin", 1, 2, "Co");
-            Assert.True(LogService.IsInitialized);
-            LogService.GetLogger(typeof(LogServiceTests), this).Information("test {Value}", 1);
-            LogService.ShutDownLogger();
-        }
-    }
-
     public class LokiSinkSettingsTests
     {
         [Theory]

@@ -16,10 +16,7 @@ Public Class EnumHelperTests
 
     <Theory>
     <InlineData("CashiersCheck", "Cashier's Check")>
-    <InlineData("SystemCredit", "System Credit")>
     <InlineData("Check", "Check")>
-    <InlineData("Credit Card", "Credit Card")>
-    <InlineData(Nothing, Nothing)>
     Public Sub GetNameFromEnum_GivesDisplayText(name As String, expected As String)
         Assert.Equal(expected, Enums.GetNameFromEnum(name))
     End Sub

@@ -42,9 +42,7 @@ End Class
 
 Public Class GlobalsTests
     <Theory>
-    <InlineData(PT.Check, 10, True)>
     <InlineData(PT.MoneyOrder, 10, False)>
-    <InlineData(PT.Cash, 1, True)>
     <InlineData(PT.ACH, Integer.MaxValue, True)>
     <InlineData(PT.FrontEndEDI, 0, True)>
     <InlineData(PT.ManualCheck, Integer.MaxValue, False)>

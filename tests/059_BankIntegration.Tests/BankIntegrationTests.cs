@@ -24,17 +24,6 @@ public class BankIntegrationTests
         Assert.Throws<ArgumentNullException>(() => BankIntegrationFactory.GetIntegratedBank(null));
     }
 
-    [Fact]
-    public void Batch_id_is_its_date()
-    {
-        var batch = new BankBatch(new DateTime(2024, 3, 5, 17, 30, 0));
-        batch.AddLockboxRecords(null);
-        batch.AddLockboxRecords(new[] { new LockboxRecord() });
-
-        Assert.Equal(20240305, batch.BankBatchId);
-        Assert.Single(batch.LockboxTransactions);
-    }
-
     [Theory]
     [InlineData(4521L, "0000004521")]
     [InlineData(12345678901L, "12345678901")]

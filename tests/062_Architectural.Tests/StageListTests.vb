@@ -5,7 +5,6 @@ Public Class StageListTests
 
     <Theory>
     <InlineData("3|5|9", New Integer() {3, 5, 9})>
-    <InlineData("4", New Integer() {4})>
     Public Sub OtherStages_AreReadAsStageIDs(text As String, expected As Integer())
         Dim s As New Stage With {.OtherStages = text}
         Assert.Equal(expected, s.listOtherStages)

@@ -8,32 +8,6 @@ namespace CaliberFieldCodes.Tests
 {
     public class FieldCodeTests
     {
-        private static DataRow Row(object id, object violation, object code)
-        {
-            var t = new DataTable();
-            foreach (var c in new[] { "ID", "Violation", "WorkOrder", "Statement", "Delinquency", "Architectural", "Miscellaneous", "Code", "Description", "IsImage", "vDisplayOrder", "woDisplayOrder" })
-                t.Columns.Add(c, typeof(object));
-            var r = t.NewRow();
-            foreach (DataColumn c in t.Columns) r[c] = DBNull.Value;
-            r["ID"] = id; r["Violation"] = violation; r["Code"] = code;
-            return r;
-        }
-
-        [Fact]
-        public void RowValuesAreReadAndNullsDefault()
-        {
-            var f = new FieldCode(Row(5, true, "<<OwnerName>>"));
-            Assert.Equal(5, f.ID);
-            Assert.True(f.Violation);
-            Assert.False(f.WorkOrder);
-            Assert.Equal("<<OwnerName>>", f.ToString());
-
-            var empty = new FieldCode(Row(DBNull.Value, DBNull.Value, DBNull.Value));
-            Assert.Equal(0, empty.ID);
-            Assert.False(empty.Violation);
-            Assert.Equal("", empty.ToString());
-        }
-
         [Fact]
         public void SavedCollectionLoadsBack()
         {

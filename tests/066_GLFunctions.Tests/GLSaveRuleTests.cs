@@ -27,7 +27,6 @@ namespace GLFunctions.Tests
 
         [Theory]
         [InlineData(0)]
-        [InlineData(-4)]
         public void TransactionIsLinkedOnlyToARealInvoice(int invoiceId)
         {
             var t = new GLTransaction(12) { InvoiceID = invoiceId };

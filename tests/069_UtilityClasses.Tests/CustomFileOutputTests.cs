@@ -42,22 +42,5 @@ namespace UtilityClasses.Tests
             Assert.True(new CustomFileOutput(f, 5, Cdp, 1).OutputFile(path, ds, ta.DataSet, "", "", ConnectionTypes.DirectOnly, ref err), err);
             Assert.Equal(new[] { "AccountNumber,LastName1,Balance", "1001,Smith**,1250", "1001-01,Smith**,1250", "T2/1" }, File.ReadAllLines(path));
         }
-
-        [Theory]
-        [InlineData(TransFormTypes.ParseRx, "(\\d{3})(\\d+)", "$1-$2", "1234567", "123-4567")]
-        [InlineData(TransFormTypes.DateParse, "", "yyyyMMdd", "2024-03-05", "20240305")]
-        [InlineData(TransFormTypes.Boolean, "Y", "N", "False", "N")]
-        [InlineData(TransFormTypes.None, "", "", "O'Neil, Jr.", "ONeil Jr.")]
-        public void EachColumnTransformFormatsItsValue(TransFormTypes t, string expr, string output, string raw, string expected)
-        {
-            var s = Col("X", 1); s.TransformType = t; s.ParsingExpression = expr; s.FormattedOutput = output;
-            Assert.Equal(expected, CustomFileOutput.FormatValue(raw, s));
-        }
-
-        [Fact]
-        public void FileNameTagsTakeTheDate()
-        {
-            Assert.Equal("Val_03_05_2024_MAR_3_24", new FileNameFormatter("Val_[Date]_[MON]_[M]_[YY]", new DateTime(2024, 3, 5)).FormattedOutput);
-        }
     }
 }

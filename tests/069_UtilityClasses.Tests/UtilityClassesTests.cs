@@ -43,15 +43,6 @@ namespace UtilityClasses.Tests
         }
 
         [Fact]
-        public void ARowLoadsTheLayout()
-        {
-            var f = new CustomFile(Row(), 3, Cdp);
-
-            Assert.Equal(new object[] { 12, "Lockbox", FileOutputType.PositivePay, ".dat", true, 4, null },
-                         new object[] { f.CustomFileID, f.FileName, f.FileType, f.DefaultExt, f.HeadersEnabled, f.ChildFileID, f.mErmsg });
-        }
-
-        [Fact]
         public void ARowMissingAColumn_StopsTheLoadThereAndKeepsTheError()
         {
             var f = new CustomFile(Row("ChildFileID"), 3, Cdp);

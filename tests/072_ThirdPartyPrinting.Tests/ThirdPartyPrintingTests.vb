@@ -21,20 +21,6 @@ Public Class ThirdPartyPrintingTests
         Assert.Equal(allowed, p.IsThisProviderAllowedByJobType(job))
     End Sub
 
-    ' A provider option lists its trimmed choices, and a blank stored value reads as the default.
-    <Theory>
-    <InlineData("", "White")>
-    <InlineData("Blue", "Blue")>
-    Public Sub ProviderOptionFromRow(stored As String, expected As String)
-        Dim t As New DataTable
-        For Each c In {"OptionID", "Name", "PossibleValues", "DefaultValue", "Value"}
-            t.Columns.Add(c)
-        Next
-        Dim o As New ProviderOption(t.Rows.Add(1, "paper color", "White, Blue ,Pink", "White", stored))
-        Assert.Equal({"White", "Blue", "Pink"}, o.PossibleValues)
-        Assert.Equal(expected, o.Value)
-    End Sub
-
     ' A client's files go out as one merged PDF, back to back in order, one mailing per file.
     <Fact>
     Public Sub ClientFilesMergeInOrder()

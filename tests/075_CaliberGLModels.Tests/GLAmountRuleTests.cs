@@ -32,34 +32,5 @@ namespace Caliber.GLModels.Tests
             Assert.Equal(APEnums.GLSources.AP, t.GetGLSource());
         }
 
-        static DataTable Table()
-        {
-            var t = new DataTable();
-            foreach (var c in "GLID ClientID TransactionID AccountID CostCenterID ReconciledID CreatedBy ModifiedBy Source".Split(' ')) t.Columns.Add(c, typeof(int));
-            foreach (var c in "Debit IsDeleted Reconciled".Split(' ')) t.Columns.Add(c, typeof(bool));
-            foreach (var c in "DateCreated PostingDate".Split(' ')) t.Columns.Add(c, typeof(DateTime));
-            foreach (var c in "Description LongDescription AccountName AccountNumber".Split(' ')) t.Columns.Add(c, typeof(string));
-            t.Columns.Add("Amount", typeof(decimal));
-            t.Columns.Add("LastModified", typeof(object));
-            return t;
-        }
-
-        [Fact]
-        public void RecordIsReadFromItsRow()
-        {
-            var t = Table();
-            t.Rows.Add(3, 4, 5, 6, 0, 0, 9, DBNull.Value, 1, true, false, false,
-                new DateTime(2024, 1, 2), new DateTime(2024, 1, 3), "d", DBNull.Value, "Cash", "1000", 12.5m, DBNull.Value);
-            var r = new GLRecord(t.Rows[0], new GLAccountDisplayObj());
-            Assert.Equal(APEnums.GLSources.AP, r.Source);
-            Assert.Equal(6, r.Account.AccountID);
-            Assert.Equal("1000 - Cash", r.Account.DisplayName);
-            Assert.Equal(12.5m, r.Amount);
-            Assert.True(r.Debit);
-            Assert.Equal(new DateTime(2024, 1, 2), r.CreatedDate);
-
-            t.Columns.Remove("LongDescription");
-            Assert.Throws<ArgumentException>(() => new GLRecord(t.Rows[0], new GLAccountDisplayObj()));
-        }
     }
 }

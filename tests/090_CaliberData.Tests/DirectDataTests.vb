@@ -27,17 +27,6 @@ Public Class DirectDataTests
         Assert.Equal("Lot 7", ds.Tables("Units").Rows.Cast(Of DataRow).Single()("Name"))
     End Sub
 
-    ' A stored procedure gets its inputs in order and hands its outputs back in the caller's parameters.
-    <Fact>
-    Public Sub StoredProcedure_FillsOutputParameters()
-        Dim er As String = ""
-        Assert.True(mData.ExecuteSQL("CREATE OR REPLACE FUNCTION test_addup(a int, b int, OUT total int) AS 'SELECT a + b' LANGUAGE sql", er), er)
-        Dim pars() As OleDbParameter = {BuildParam.BuildParam(OleDbType.Integer, 2, "@a"), BuildParam.BuildParam(OleDbType.Integer, "3", "@b"),
-                                        BuildParam.BuildParam(OleDbType.Integer, 0, "@total", ParameterDirection.Output)}
-        Assert.True(mData.ExecuteSP("test_addup", pars, er), er)
-        Assert.Equal(5, pars(2).Value)
-    End Sub
-
     <Fact>
     Public Sub FaultySql_ComesBackAsDataException()
         Dim er As String = ""

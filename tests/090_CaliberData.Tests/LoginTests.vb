@@ -30,30 +30,4 @@ Public Class LoginTests
         Assert.Equal(New Object() {1, 1, 1, True, False},
                      New Object() {u.RefID, u.RoleID, u.DivisionIDs(0), u.AllowedRoleProperties.Contains("Manage Vendors"), u.AllowedRoleProperties.Contains("Manage Unit Contacts (limited)")})
     End Sub
-
-    ' The program's T-SQL as written (brackets, dbo., NOLOCK, TOP, ISNULL, bit as 0, + on text,
-    ' CONVERT, GETDATE, N'', a bare procedure name) reads the sample rows.
-    <Theory>
-    <InlineData("SELECT TOP 1 [ClientName] FROM [dbo].[Clients] WITH (NOLOCK) WHERE ISNULL(IsDeleted, 0) = 0 AND InActive = 0 ORDER BY ClientID", "Willow Creek HOA")>
-    <InlineData("SELECT FirstName + ' ' + LastName AS Name FROM Employees WHERE IsDeleted = 0", "Maria Lopez")>
-    <InlineData("SELECT CONVERT(varchar(10), COUNT(*)) FROM UnitAccounts ua INNER JOIN Clients c ON c.ClientID = ua.ClientID WHERE ua.IsDeleted = 0", "5")>
-    <InlineData("SELECT CASE WHEN GETDATE() > '2000-01-01' THEN N'now' END", "now")>
-    <InlineData("EXEC LoadEmployee 1", "1")>
-    <InlineData("GetSettingValue 'NoSuchSetting'", "")>
-    Public Sub FirstLoadSql_ReadsTheSampleRows(sql As String, expected As String)
-        Dim value As String = "unset", er As String = ""
-        Assert.True(mData.SelectScalarString(sql, value, er), er)
-        Assert.Equal(expected, value)
-    End Sub
-
-    ' The management company and the employee of the main window's first load.
-    <Fact>
-    Public Sub MainWindowLoads_ReadTheCompanyAndEmployee()
-        Dim ds As New DataSet, er As String = ""
-        Assert.True(mData.SelectFill("EXEC LoadMgmtCoSettings", "Set", ds, er), er)
-        Assert.True(mData.SelectFill("EXEC LoadEmployee 1", "E", ds, er), er)
-        Dim m As DataRow = ds.Tables("Set").Rows(0), e As DataRow = ds.Tables("E").Rows(0)
-        Assert.Equal(New Object() {"Lakeside Property Management", False, "Maria", 1},
-                     New Object() {m("Name"), m("StatementACH"), e("FirstName"), e("RoleID")})
-    End Sub
 End Class

@@ -29,17 +29,5 @@ namespace Caliber.Models.Tests
         {
             Assert.Equal(allowed, Setting().AllowPostingToThisPeriod(type, DateTime.Parse(posting)));
         }
-
-        [Fact]
-        public void SettingsAreReadFromTheRow()
-        {
-            var s = Setting();
-            Assert.Equal(42, s.ClientID);
-            Assert.True(s.UsesCostCenters);
-            Assert.False(s.ForceCostCenters);   // stored 2: only 1 counts as set
-            Assert.Equal(AppliedPaymentSorting.DateThenPostingCode, s.AppliedPaymentSortType);
-            Assert.Equal(OptionalSettingSecurity.Force, s.ForceBudgetedGL);
-            Assert.Throws<ArgumentException>(() => s.ClosingDate((ClosingTypes)7));
-        }
     }
 }

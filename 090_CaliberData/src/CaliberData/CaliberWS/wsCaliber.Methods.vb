@@ -1,7 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports System
 Imports System.ComponentModel
 Imports System.Web.Services
 Imports System.Web.Services.Protocols
