@@ -193,6 +193,9 @@ namespace DevExpress.XtraBars.Docking
         }
     }
 
+    /// <summary>The panel inside a DockPanel that holds its controls.</summary>
+    public class ControlContainer : Panel { }
+
     /// <summary>A docked tool window: a panel with a caption bar that hosts the controls added to it.</summary>
     public class DockPanel : Panel
     {
@@ -204,22 +207,40 @@ namespace DevExpress.XtraBars.Docking
         internal Form FloatForm;
         internal readonly DockPanelCollection ChildPanels = new DockPanelCollection();
 
+        readonly ControlContainer container = new ControlContainer { Dock = System.Windows.Forms.DockStyle.Fill };
+        Size minimumSize;
+
         public DockPanel()
         {
             Padding = new Padding(0, CaptionHeight, 0, 0);
             Size = fullSize;
             SetStyle(ControlStyles.ResizeRedraw | ControlStyles.OptimizedDoubleBuffer, true);
+            base.Controls.Add(container);
         }
-        /// <summary>A form put in the panel is shown inside it (as a child control, without its frame).</summary>
+        /// <summary>The controls put in the panel go into its ControlContainer (a form shown inside it,
+        /// without its frame); the panels docked inside it stay its own children.</summary>
         protected override ControlCollection CreateControlsInstance() => new HostControls(this);
         class HostControls : ControlCollection
         {
-            public HostControls(Control owner) : base(owner) { }
+            readonly DockPanel panel;
+            public HostControls(DockPanel owner) : base(owner) { panel = owner; }
             public override void Add(Control value)
             {
+                if (value is DockPanel || value is ControlContainer || panel.container == null) { base.Add(value); return; }
                 if (value is Form f && f.TopLevel) { f.TopLevel = false; f.FormBorderStyle = FormBorderStyle.None; f.Visible = true; }
-                base.Add(value);
+                panel.container.Controls.Add(value);
             }
+            public override void Remove(Control value)
+            {
+                if (value != null && value.Parent == panel.container) panel.container.Controls.Remove(value); else base.Remove(value);
+            }
+        }
+
+        /// <summary>The least size of the panel's floating window; a docked panel takes the room its side gives it.</summary>
+        public new Size MinimumSize
+        {
+            get => minimumSize;
+            set { minimumSize = value; if (FloatForm != null) FloatForm.MinimumSize = value; }
         }
         public Guid ID { get; set; } = Guid.NewGuid();
         public DockManager Manager { get; internal set; }
@@ -275,7 +296,7 @@ namespace DevExpress.XtraBars.Docking
                 if (visibility == DockVisibility.Hidden) { FloatForm?.Hide(); return; }
                 if (FloatForm == null || FloatForm.IsDisposed)
                 {
-                    FloatForm = new Form { FormBorderStyle = FormBorderStyle.SizableToolWindow, ShowInTaskbar = false, Text = Text, StartPosition = FormStartPosition.Manual, Location = FloatLocation, ClientSize = fullSize };
+                    FloatForm = new Form { FormBorderStyle = FormBorderStyle.SizableToolWindow, ShowInTaskbar = false, Text = Text, StartPosition = FormStartPosition.Manual, Location = FloatLocation, ClientSize = fullSize, MinimumSize = minimumSize };
                     FloatForm.FormClosing += (s, e) => { if (e.CloseReason == CloseReason.UserClosing) { e.Cancel = true; Close(); } };
                 }
                 SetDock(System.Windows.Forms.DockStyle.Fill);
