@@ -645,7 +645,7 @@ NotError:
 
     End Sub
 
-    Private Sub mniCaliberDefaultTheme_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub mniCaliberDefaultTheme_Click(ByVal sender As Object, ByVal e As EventArgs) Handles bbiCaliberDefaultTheme.DownChanged
         ChangeTheme("CaliberDefault", False)
     End Sub
 

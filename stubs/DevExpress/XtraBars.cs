@@ -603,14 +603,26 @@ namespace DevExpress.XtraBars
             set { allowDrawArrow = value; foreach (var l in Links) if (l.ToolItem is ToolStripDropDownButton d) d.ShowDropDownArrow = value; }
         }
         public event ItemClickEventHandler DownChanged;
+        /// <summary>The pressed state; pressing one button of a group (GroupIndex) releases the others.</summary>
         public bool Down
         {
             get => down;
-            set { if (down == value) return; down = value; foreach (var l in Links) if (l.ToolItem is ToolStripButton b) b.Checked = value; DownChanged?.Invoke(this, new ItemClickEventArgs(this, Links.FirstOrDefault())); }
+            set
+            {
+                if (down == value) return;
+                down = value;
+                foreach (var l in Links) if (l.ToolItem is ToolStripButton b) b.Checked = value;
+                if (value && GroupIndex != 0 && Manager != null)
+                    foreach (var other in Manager.Items.OfType<BarButtonItem>().Where(o => o != this && o.GroupIndex == GroupIndex).ToList()) other.Down = false;
+                DownChanged?.Invoke(this, new ItemClickEventArgs(this, Links.FirstOrDefault()));
+            }
         }
+        /// <summary>A check button (or a drop-down button with no menu to open) toggles its pressed state;
+        /// in a group without AllowAllUp the pressed button stays pressed.</summary>
         protected override void OnClick(ItemClickEventArgs e)
         {
-            if (ButtonStyle == BarButtonStyle.Check || ButtonStyle == BarButtonStyle.CheckDropDown) Down = !Down;
+            bool toggles = ButtonStyle == BarButtonStyle.Check || ButtonStyle == BarButtonStyle.CheckDropDown || ButtonStyle == BarButtonStyle.DropDown && !HasDropDown;
+            if (toggles && !(Down && GroupIndex != 0 && !AllowAllUp)) Down = !Down;
         }
     }
 

@@ -323,12 +323,22 @@ namespace DevExpress.XtraEditors
             if (buttonPanel == null) return;
             buttonPanel.Controls.Clear();
             int w = 0;
+            Panel spin = null;  // the up and down arrows share one narrow column, one above the other
             for (int i = Properties.Buttons.Count - 1; i >= 0; i--)
             {
                 var eb = Properties.Buttons[i];
                 if (!eb.Visible) continue;
+                bool arrow = eb.Kind == ButtonPredefines.SpinUp || eb.Kind == ButtonPredefines.SpinDown;
                 var b = new Button { Text = eb.DisplayText(), Image = eb.Image, Enabled = eb.Enabled, Dock = DockStyle.Right, Width = eb.Width > 0 ? eb.Width : 20, Tag = eb, TabStop = false, FlatStyle = FlatStyle.Flat };
                 b.Click += (s, e) => PerformClick((EditorButton)((Button)s).Tag);
+                if (arrow)
+                {
+                    if (spin == null) { spin = new Panel { Dock = DockStyle.Right, Width = 16 }; buttonPanel.Controls.Add(spin); w += spin.Width; }
+                    b.Dock = eb.Kind == ButtonPredefines.SpinUp ? DockStyle.Top : DockStyle.Fill;
+                    b.Height = Math.Max(Height / 2, 1); b.Padding = Padding.Empty; b.Font = new Font(b.Font.FontFamily, 5f);
+                    spin.Controls.Add(b);
+                    continue;
+                }
                 buttonPanel.Controls.Add(b);
                 w += b.Width;
             }
