@@ -9,6 +9,7 @@ Imports DevExpress.XtraGrid.Views.Base
 Imports DevExpress.XtraGrid.Views.Grid
 Imports iTextSharp.text
 Imports iTextSharp.text.pdf
+Imports Font = System.Drawing.Font
 Imports AlmeVo
 Imports SharedObjects
 Imports ThemeTools
