@@ -133,15 +133,6 @@ namespace DevExpress.Data
             MoreRowsAvailable = res.MoreRowsAvailable && rows.Count > before;
             return rows.Count > before;
         }
-        /// <summary>Distinct values of a column, through the GetUniqueValues handler.</summary>
-        public object[] UniqueValues(string field)
-        {
-            var e = new VirtualServerModeGetUniqueValuesEventArgs(new Filtering.OperandProperty(field), config, CancellationToken.None);
-            GetUniqueValues?.Invoke(this, e);
-            if (e.UniqueValuesTask == null) return new object[0];
-            if (e.UniqueValuesTask.Status == TaskStatus.Created) e.UniqueValuesTask.Start();
-            return e.UniqueValuesTask.Result;
-        }
         public PropertyDescriptorCollection GetItemProperties(PropertyDescriptor[] listAccessors) =>
             RowType != null ? TypeDescriptor.GetProperties(RowType) : (rows.Count > 0 ? TypeDescriptor.GetProperties(rows[0]) : new PropertyDescriptorCollection(null));
         public string GetListName(PropertyDescriptor[] listAccessors) => RowType?.Name ?? "";
@@ -170,7 +161,6 @@ namespace DevExpress.Data.Filtering
             return new CriteriaOperator(criteria);
         }
         public static string ToString(CriteriaOperator criteria) => criteria?.ToString() ?? "";
-        public static bool ReferenceEqualsNull(CriteriaOperator criteria) => ReferenceEquals(criteria, null);
         public string LegacyToString() => ToString();
         public override string ToString() => text;
         public override bool Equals(object obj) => obj is CriteriaOperator c && c.ToString() == ToString();

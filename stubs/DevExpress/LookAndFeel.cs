@@ -17,13 +17,11 @@ namespace DevExpress.LookAndFeel
         public static UserLookAndFeel Default => defaultLF ?? (defaultLF = new UserLookAndFeel(null));
         public UserLookAndFeel ActiveLookAndFeel => UseDefaultLookAndFeel && this != Default ? Default : this;
         public bool UseDefaultLookAndFeel { get; set; } = true;
-        public bool UseWindowsXPTheme { get; set; }
         public LookAndFeelStyle Style { get; set; } = LookAndFeelStyle.Skin;
         public string SkinName { get => skinName; set { skinName = value; StyleChanged?.Invoke(this, EventArgs.Empty); } }
         public string ActiveSkinName => ActiveLookAndFeel.SkinName;
         public event EventHandler StyleChanged;
         public void SetSkinStyle(string skinName) { UseDefaultLookAndFeel = false; SkinName = skinName; }
-        public void SetDefaultStyle() { UseDefaultLookAndFeel = true; }
     }
 
     public static class LookAndFeelHelper
@@ -59,7 +57,6 @@ namespace DevExpress.Skins
         public Color BackColor { get; set; } = SystemColors.Window;
         public Color BackColor2 { get; set; } = SystemColors.Window;
         public Color ForeColor { get; set; } = SystemColors.WindowText;
-        public Color SolidImageCenterColor { get; set; } = SystemColors.Window;
         public Color All { get => ForeColor; set { ForeColor = value; } }
         public Color GetBackColor() => BackColor;
         public Color GetForeColor() => ForeColor;
@@ -67,7 +64,6 @@ namespace DevExpress.Skins
 
     public class SkinProperties : System.Collections.Generic.Dictionary<string, object>
     {
-        public Color GetColor(string name) => TryGetValue(name, out var v) && v is Color c ? c : Color.Empty;
     }
 
     /// <summary>A named set of skin elements; unknown names give a new element with system colours.</summary>
@@ -145,9 +141,7 @@ namespace DevExpress.Skins
         public static bool FormSkinsEnabled { get; private set; }
         /// <summary>Lets forms paint their title bars in the skin.</summary>
         public static void EnableFormSkins() => FormSkinsEnabled = true;
-        public static void DisableFormSkins() => FormSkinsEnabled = false;
         public void RegisterSkin(Info.SkinBlobXmlCreator creator) { if (creator != null && !names.Contains(creator.SkinName)) names.Add(creator.SkinName); }
-        public System.Collections.Generic.IReadOnlyList<string> SkinNames => names;
     }
 }
 

@@ -286,7 +286,6 @@ namespace DevExpress.Utils
     public class ToolTipController : Component
     {
         readonly ToolTip tip = new ToolTip();
-        public static ToolTipController DefaultController { get; } = new ToolTipController();
         public ToolTipController() { }
         public ToolTipController(IContainer container) : this() { container?.Add(this); }
         public int InitialDelay { get => tip.InitialDelay; set => tip.InitialDelay = value; }
@@ -398,8 +397,6 @@ namespace DevExpress.Utils.Drawing
         public ObjectPainter() : this(1) { }
         public ObjectPainter(int borderWidth) { border = borderWidth; }
         public Rectangle CalcBoundsByClientRectangle(ObjectInfoArgs e) => Rectangle.Inflate(e.Bounds, border, border);
-        public Rectangle GetObjectClientRectangle(ObjectInfoArgs e) => Rectangle.Inflate(e.Bounds, -border, -border);
-        public virtual void DrawObject(ObjectInfoArgs e) { if (e.Graphics != null) ControlPaint.DrawBorder(e.Graphics, e.Bounds, SystemColors.ControlDark, ButtonBorderStyle.Solid); }
     }
 }
 

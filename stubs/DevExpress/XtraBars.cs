@@ -202,8 +202,6 @@ namespace DevExpress.XtraBars
         public void BeginUpdate() { }
         public void EndUpdate() { }
         public void ForceInitialize() { }
-        public void ForceLinkCreate() { }
-        public int GetNewItemId() => ++MaxItemId;
         /// <summary>Raised before a context menu set by SetPopupContextMenu opens; Cancel keeps it closed.</summary>
         public event QueryShowPopupMenuEventHandler QueryShowPopupMenu;
         readonly Dictionary<Control, PopupMenu> contextMenus = new Dictionary<Control, PopupMenu>();
@@ -335,7 +333,6 @@ namespace DevExpress.XtraBars
         }
         /// <summary>Shows an item on this bar and returns the new link.</summary>
         public BarItemLink AddItem(BarItem item) => ItemLinks.Add(item);
-        public BarItemLink InsertItem(BarItemLink before, BarItem item) => ItemLinks.Insert(before == null ? ItemLinks.Count : ItemLinks.IndexOf(before), item);
         public void AddItems(BarItem[] items) { foreach (var i in items) AddItem(i); }
     }
 
@@ -404,7 +401,6 @@ namespace DevExpress.XtraBars
             ToolItem?.Owner?.Focus();
             ToolItem?.Select();
         }
-        public Rectangle ScreenBounds => ToolItem?.Owner == null ? Rectangle.Empty : ToolItem.Owner.RectangleToScreen(ToolItem.Bounds);
     }
 
     public class BarButtonItemLink : BarItemLink { internal BarButtonItemLink(BarItem item, Bar bar) : base(item, bar) { } }
@@ -504,7 +500,6 @@ namespace DevExpress.XtraBars
         /// <summary>The shortcut text a menu link shows beside its caption.</summary>
         public string ShortcutKeyDisplayString { get => shortcutText; set { shortcutText = value; Update(); } }
         string shortcutText;
-        public BarItemLink[] LinksArray => Links.ToArray();
         public string Caption { get => caption; set { caption = value ?? ""; Update(); } }
         public string Hint { get => hint; set { hint = value ?? ""; Update(); } }
         /// <summary>The name accessibility tools read for the item's shown links.</summary>

@@ -109,7 +109,6 @@ namespace DevExpress.XtraEditors.Controls
         public void Remove(EditorButton button) => List.Remove(button);
         public int IndexOf(EditorButton button) => List.IndexOf(button);
         public bool Contains(EditorButton button) => List.Contains(button);
-        public int VisibleCount { get { int n = 0; foreach (EditorButton b in List) if (b.Visible) n++; return n; } }
         protected override void OnInsertComplete(int index, object value) { RaiseChanged(); }
         protected override void OnRemoveComplete(int index, object value) { RaiseChanged(); }
         protected override void OnClearComplete() { RaiseChanged(); }

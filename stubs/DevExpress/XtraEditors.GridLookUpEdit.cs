@@ -67,7 +67,6 @@ namespace DevExpress.XtraEditors.Repository
         public override string EditorTypeName => "GridLookUpEdit";
         /// <summary>The grid view whose visible columns the drop-down shows.</summary>
         public GridView View { get => view ?? (view = new GridView()); set => view = value; }
-        public GridView PopupView => View;
         /// <summary>Typing completes the text from the first row whose display text starts with it.</summary>
         public bool AutoComplete { get; set; } = true;
         /// <summary>Typing opens the drop-down at once.</summary>

@@ -158,11 +158,6 @@ namespace DevExpress.XtraEditors.Repository
             for (int i = 0; i < rows.Count; i++) if (Equals(Field(rows[i], fieldName), value)) return i;
             return -1;
         }
-        public object GetDataSourceValue(string fieldName, int rowIndex)
-        {
-            var rows = Rows();
-            return rowIndex >= 0 && rowIndex < rows.Count ? Field(rows[rowIndex], fieldName) : null;
-        }
         protected override string DefaultDisplayText(object editValue)
         {
             int i = IndexOfValue(editValue);

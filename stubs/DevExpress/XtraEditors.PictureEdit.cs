@@ -21,7 +21,6 @@ namespace DevExpress.XtraEditors.Repository
         public override string EditorTypeName => "PictureEdit";
         public PictureSizeMode SizeMode { get => sizeMode; set { sizeMode = value; OnPropertiesChanged(); } }
         public CameraMenuItemVisibility ShowCameraMenuItem { get; set; }
-        public bool ShowMenu { get; set; } = true;
         public float ZoomAccelerationFactor { get; set; } = 1f;
         ContextMenuStrip contextMenu;
         /// <summary>The menu a right-click on the picture opens.</summary>

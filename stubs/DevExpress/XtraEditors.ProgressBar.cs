@@ -46,7 +46,6 @@ namespace DevExpress.XtraEditors
             set => EditValue = Math.Max(Properties.Minimum, Math.Min(Properties.Maximum, value));
         }
         public void Increment(int value) => Position += value;
-        public void PerformStep() => Position += Properties.Step;
         void ApplyRange()
         {
             if (bar == null) return;

@@ -21,7 +21,6 @@ namespace DevExpress.XtraEditors.Repository
         public override string EditorTypeName => "RichTextEdit";
         public DocumentFormat DocumentFormat { get; set; } = DocumentFormat.Rtf;
         public ScrollbarOptions OptionsVerticalScrollbar { get; } = new ScrollbarOptions();
-        public ScrollbarOptions OptionsHorizontalScrollbar { get; } = new ScrollbarOptions();
         public bool ShowCaretInReadOnly { get; set; } = true;
         /// <summary>The plain text of a document held as RTF, HTML or text.</summary>
         public string ToPlainText(object value)

@@ -110,7 +110,6 @@ namespace DevExpress.XtraEditors.Repository
         public char PasswordChar { get => passwordChar; set { passwordChar = value; OnPropertiesChanged(); } }
         public bool UseSystemPasswordChar { get => systemPassword; set { systemPassword = value; OnPropertiesChanged(); } }
         public EditValueChangedFiringMode EditValueChangedFiringMode { get; set; }
-        public int EditValueChangedDelay { get; set; }
         public bool ValidateOnEnterKey { get; set; }
         public bool HideSelection { get; set; } = true;
         public HorzAlignment TextAlignment { get => Appearance.TextOptions.HAlignment; set => Appearance.TextOptions.HAlignment = value; }
@@ -171,8 +170,6 @@ namespace DevExpress.XtraEditors.Repository
         public RepositoryItemPopupBase() { Buttons.Add(new EditorButton(ButtonPredefines.Combo)); }
         public override string EditorTypeName => "PopupBaseEdit";
         public ShowDropDown ShowDropDown { get; set; }
-        public bool CloseOnOuterMouseClick { get; set; } = true;
-        public Size PopupFormSize { get; set; }
         public Size PopupFormMinSize { get; set; }
         public event EventHandler Popup;
         public event CancelEventHandler QueryPopUp;
@@ -235,8 +232,6 @@ namespace DevExpress.XtraEditors.Repository
         /// <summary>Named mask settings (MaskManagerType, useAdvancingCaret ...), kept as set.</summary>
         public MaskSettingsCollection MaskSettings { get; } = new MaskSettingsCollection();
         public DefaultBoolean AllowNullInput { get; set; }
-        public DefaultBoolean VistaEditTime { get; set; }
-        public DefaultBoolean ShowWeekNumbers { get; set; }
         public CalendarView CalendarView { get; set; }
         public VistaCalendarViewStyle VistaCalendarViewStyle { get; set; }
         public DateTime? EditValueMinMaxValue(DateTime d)
@@ -300,7 +295,6 @@ namespace DevExpress.XtraEditors.Repository
         public bool WordWrap { get; set; } = true;
         public bool AcceptsReturn { get; set; } = true;
         public bool AcceptsTab { get; set; }
-        public int LinesCount { get; set; }
         ContextMenuStrip contextMenu;
         /// <summary>The menu a right-click on the memo opens.</summary>
         public ContextMenuStrip ContextMenuStrip { get => contextMenu; set { contextMenu = value; if (OwnerEdit != null) OwnerEdit.ContextMenuStrip = value; } }
@@ -399,11 +393,8 @@ namespace DevExpress.XtraEditors.Mask
         public MaskType MaskType { get => type; set { type = value; owner?.OnPropertiesChanged(); } }
         public string EditMask { get => editMask; set { editMask = value ?? ""; owner?.OnPropertiesChanged(); } }
         public bool UseMaskAsDisplayFormat { get; set; }
-        public bool SaveLiteral { get; set; } = true;
-        public bool IgnoreMaskBlank { get; set; } = true;
         public bool ShowPlaceHolders { get; set; } = true;
         public char PlaceHolder { get; set; } = '_';
-        public bool BeepOnError { get; set; }
         public AutoCompleteType AutoComplete { get; set; }
         public System.Globalization.CultureInfo Culture { get; set; }
     }

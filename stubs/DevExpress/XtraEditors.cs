@@ -78,7 +78,6 @@ namespace DevExpress.XtraEditors
         public object OldEditValue { get; private set; }
         public virtual bool ReadOnly { get => properties.ReadOnly; set => properties.ReadOnly = value; }
         public string ErrorText { get; set; }
-        public bool InplaceType => false;
 
         /// <summary>The value edited. Setting it raises EditValueChanging (which may cancel it) and EditValueChanged.</summary>
         [Bindable(true)]
@@ -131,7 +130,6 @@ namespace DevExpress.XtraEditors
         /// <summary>Layout of the editor for painting code.</summary>
         public virtual ViewInfo.BaseEditViewInfo GetViewInfo() => new ViewInfo.BaseEditViewInfo(this);
         public virtual void SelectAll() { }
-        public void SendKey(Keys key) => OnKeyDown(new KeyEventArgs(key));
         protected override void OnKeyDown(KeyEventArgs e) { base.OnKeyDown(e); properties.RaiseKeyDown(this, e); }
         protected override void OnKeyUp(KeyEventArgs e) { base.OnKeyUp(e); properties.RaiseKeyUp(this, e); }
         protected override void OnMouseLeave(EventArgs e) { base.OnMouseLeave(e); properties.RaiseMouseLeave(this, e); }
@@ -393,7 +391,6 @@ namespace DevExpress.XtraEditors
             Popup?.Invoke(this, EventArgs.Empty); Properties.RaisePopup(this);
         }
         public virtual void ClosePopup() => FinishPopup(true, PopupCloseMode.Normal);
-        public virtual void CancelPopup() => FinishPopup(false, PopupCloseMode.Cancel);
         bool closing;
         /// <summary>Closes the popup: QueryCloseUp, CloseUp (which may change or refuse the value), then Closed.</summary>
         protected void FinishPopup(bool accept, PopupCloseMode mode)
@@ -670,8 +667,6 @@ namespace DevExpress.XtraEditors
         public AppearanceObject AppearanceHovered { get; } = new AppearanceObject();
         public AppearanceObject AppearanceDisabled { get; } = new AppearanceObject();
         public AppearanceObject AppearancePressed { get; } = new AppearanceObject();
-        public bool AllowHtmlString { get; set; }
-        public bool LineVisible { get; set; }
         public IStyleController StyleController { get; set; }
         public LookAndFeel.UserLookAndFeel LookAndFeel { get; } = new LookAndFeel.UserLookAndFeel(null);
         public LabelAutoSizeMode AutoSizeMode
@@ -850,7 +845,6 @@ namespace DevExpress.XtraEditors
     {
         public LookAndFeel.UserLookAndFeel LookAndFeel { get; } = new LookAndFeel.UserLookAndFeel(null);
         public AppearanceObject Appearance { get; } = new AppearanceObject();
-        public bool AllowFormSkin { get; set; }
         FormIconOptions iconOptions;
         public FormIconOptions IconOptions => iconOptions ?? (iconOptions = new FormIconOptions(this));
         public FormBorderEffect FormBorderEffect { get; set; }
@@ -907,8 +901,6 @@ namespace DevExpress.XtraEditors
         void ISupportInitialize.BeginInit() => SuspendLayout(); void ISupportInitialize.EndInit() => ResumeLayout();
         public AppearanceObject Appearance { get; } = new AppearanceObject();
         public LookAndFeel.UserLookAndFeel LookAndFeel { get; } = new LookAndFeel.UserLookAndFeel(null);
-        public BorderStyles BorderStyle2 { get; set; }
-        public bool HotTrackItems { get; set; }
         public int ItemCount => Items.Count;
         public object GetItemValue(int index) => Items[index] is ListBoxItem li ? li.Value : Items[index];
         public void ForceInitialize() { }
@@ -1007,7 +999,6 @@ namespace DevExpress.XtraEditors
         }
         protected virtual void OnItemCheck(ItemCheckEventArgs e) => ItemCheck?.Invoke(this, e);
         protected virtual void OnSelectedIndexChanged(EventArgs e) => SelectedIndexChanged?.Invoke(this, e);
-        public CheckState GetItemCheckState(int index) => Items[index].CheckState;
         public override bool GetItemChecked(int index) => Items[index].CheckState == CheckState.Checked;
         public void SetItemChecked(int index, bool value) => Items[index].CheckState = value ? CheckState.Checked : CheckState.Unchecked;
         public void SetItemCheckState(int index, CheckState value) => Items[index].CheckState = value;

@@ -16,7 +16,6 @@ namespace DevExpress.XtraGrid
         { SummaryType = summaryType; FieldName = fieldName ?? ""; DisplayFormat = displayFormat ?? ""; }
         /// <summary>The value worked out by the last UpdateTotalSummary.</summary>
         public object SummaryValue { get; internal set; }
-        public string SummaryText => SummaryValue == null ? "" : DisplayFormat.Length > 0 ? string.Format(DisplayFormat, SummaryValue) : SummaryValue.ToString();
     }
 
     public class GridColumnSummaryItemCollection : List<GridColumnSummaryItem>

@@ -200,10 +200,6 @@ namespace DevExpress.XtraGrid.Views.Grid
     public class GridOptionsPrint
     {
         public bool AutoWidth { get; set; } = true;
-        public bool PrintHeader { get; set; } = true;
-        public bool PrintFooter { get; set; } = true;
-        public bool PrintDetails { get; set; }
-        public bool ExpandAllDetails { get; set; }
         public bool PrintPreview { get; set; }
         public bool EnableAppearanceEvenRow { get; set; }
         public bool EnableAppearanceOddRow { get; set; }
@@ -211,7 +207,6 @@ namespace DevExpress.XtraGrid.Views.Grid
     public class OptionsImageLoad
     {
         public Size DesiredThumbnailSize { get; set; }
-        public bool AsyncLoad { get; set; }
     }
 
     public partial class GridView

@@ -59,7 +59,6 @@ namespace DevExpress.XtraGrid.Views.Grid
             return v;
         }
 
-        public bool GetMasterRowExpanded(int rowHandle) => detailViews.Keys.Any(k => k.Item1 == rowHandle);
 
         /// <summary>Opens (or closes) the detail rows of a master row.</summary>
         public void SetMasterRowExpanded(int rowHandle, int relationIndex, bool expand)

@@ -17,7 +17,6 @@ namespace DevExpress.Data
         public object FieldValue { get; internal set; }
         public int RowHandle { get; internal set; }
         public bool IsGroupSummary { get; internal set; }
-        public bool IsTotalSummary => !IsGroupSummary;
     }
 
     public delegate void CustomSummaryEventHandler(object sender, CustomSummaryEventArgs e);

@@ -68,7 +68,6 @@ namespace DevExpress.XtraGrid.Views.Grid
     public class GridOptionsNavigation
     {
         public bool AutoFocusNewRow { get; set; }
-        public bool AutoMoveRowFocus { get; set; } = true;
         public bool EnterMoveNextColumn { get; set; }
         /// <summary>Whether Tab moves the focus from cell to cell (else out of the grid).</summary>
         public bool UseTabKey { get => useTab; set { useTab = value; View?.ApplyTabKey(); } }

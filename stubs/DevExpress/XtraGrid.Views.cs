@@ -75,8 +75,6 @@ namespace DevExpress.XtraGrid.Views.Base
         public void EndInit() { }
         public virtual void SaveLayoutToXml(string xmlFile) { }
         public virtual void RestoreLayoutFromXml(string xmlFile) { }
-        public void SaveLayoutToStream(Stream stream) { }
-        public void RestoreLayoutFromStream(Stream stream) { }
         public virtual void Invalidate() => GridControl?.Invalidate();
         public bool Focus() => GridControl != null && GridControl.Focus();
         public bool IsDesignMode => GridControl != null && GridControl.Site != null && GridControl.Site.DesignMode;
@@ -347,8 +345,6 @@ namespace DevExpress.XtraGrid.Views.Base
         /// <summary>A new non-empty filter is switched on, as one the user picks in a column filter.</summary>
         public string ActiveFilterString { get => activeFilter; set { activeFilter = value ?? ""; if (activeFilter.Length > 0) activeFilterEnabled = true; ColumnFilterChanged?.Invoke(this, EventArgs.Empty); if (GridControl != null) Rebuild(false); } }
         public bool ActiveFilterEnabled { get => activeFilterEnabled; set { activeFilterEnabled = value; if (GridControl != null && activeFilter.Length > 0) Rebuild(false); } }
-        public Data.Filtering.CriteriaOperator ActiveFilterCriteria { get => Data.Filtering.CriteriaOperator.Parse(activeFilter); set => ActiveFilterString = value?.ToString() ?? ""; }
-        public void ClearColumnsFilter() => ActiveFilterString = "";
 
         // ---- rows and values ----
         public int RowCount => rows.Count;
@@ -374,7 +370,6 @@ namespace DevExpress.XtraGrid.Views.Base
         public object GetFocusedRowCellValue(string fieldName) => GetRowCellValue(focused, fieldName);
         public string GetRowCellDisplayText(int rowHandle, GridColumn column) => IsValidRowHandle(rowHandle) ? GetListSourceDisplayText(rows[rowHandle], column) : "";
         public string GetRowCellDisplayText(int rowHandle, string fieldName) => GetRowCellDisplayText(rowHandle, Columns.ColumnByFieldName(fieldName));
-        public string GetFocusedDisplayText() => FocusedColumn == null ? "" : GetRowCellDisplayText(focused, FocusedColumn);
         public object GetListSourceRowCellValue(int listSourceRowIndex, GridColumn column)
         {
             if (column == null || listSourceRowIndex < 0 || listSourceRowIndex >= list.Count) return null;
@@ -504,12 +499,6 @@ namespace DevExpress.XtraGrid.Views.Base
             ShowSelection();
             SelectionChanged?.Invoke(this, new SelectionChangedEventArgs(CollectionChangeAction.Refresh, GridControl.InvalidRowHandle));
         }
-        public void SelectRange(int startRowHandle, int endRowHandle)
-        {
-            for (int h = Math.Min(startRowHandle, endRowHandle); h <= Math.Max(startRowHandle, endRowHandle); h++) if (IsValidRowHandle(h) && !selected.Contains(h)) selected.Add(h);
-            ShowSelection();
-            SelectionChanged?.Invoke(this, new SelectionChangedEventArgs(CollectionChangeAction.Refresh, GridControl.InvalidRowHandle));
-        }
         public void MoveFirst() { if (rows.Count > 0) FocusedRowHandle = 0; }
         public void MoveLast() { LoadMoreRows(); if (rows.Count > 0) FocusedRowHandle = rows.Count - 1; }
         /// <summary>For a server-mode source: fetches the next batch, as when the last row comes into view.</summary>
@@ -519,7 +508,6 @@ namespace DevExpress.XtraGrid.Views.Base
         }
         public void MoveNext() { if (focused + 1 < rows.Count) FocusedRowHandle = focused + 1; }
         public void MovePrev() { if (focused > 0) FocusedRowHandle = focused - 1; }
-        public void MoveBy(int delta) => FocusedRowHandle = Math.Max(0, Math.Min(rows.Count - 1, focused + delta));
         public int TopRowIndex
         {
             get => GridControl != null && GridControl.Grid.RowCount > 0 ? Math.Max(0, GridControl.Grid.FirstDisplayedScrollingRowIndex) : 0;
@@ -747,11 +735,7 @@ namespace DevExpress.XtraGrid.Views.Base
         public DefaultBoolean AllowPartialGroups { get; set; }
         public bool AutoPopulateColumns { get; set; } = true;
         public bool AutoSelectAllInEditor { get; set; } = true;
-        public bool AllowIncrementalSearch { get; set; }
-        public bool ImmediateUpdateRowPosition { get; set; } = true;
         public EditorShowMode EditorShowMode { get; set; }
-        public bool AutoExpandAllGroups { get; set; }
-        public bool AllowSortAnimation { get; set; }
     }
 
     public class ColumnViewOptionsSelection
@@ -762,7 +746,6 @@ namespace DevExpress.XtraGrid.Views.Base
         public bool EnableAppearanceHideSelection { get; set; } = true;
         public bool UseIndicatorForSelection { get; set; } = true;
         public GridMultiSelectMode MultiSelectMode { get; set; }
-        public bool InvertSelection { get; set; }
         public int CheckBoxSelectorColumnWidth { get; set; }
         public DefaultBoolean ShowCheckBoxSelectorInColumnHeader { get; set; }
     }
@@ -786,7 +769,6 @@ namespace DevExpress.XtraGrid.Views.Base
         public bool ShowFindButton { get; set; } = true;
         public bool ShowClearButton { get; set; } = true;
         public FindMode FindMode { get; set; }
-        public int FindDelay { get; set; } = 1000;
     }
     public enum FindMode { Default = 0, Always, FindClick }
 
@@ -794,14 +776,12 @@ namespace DevExpress.XtraGrid.Views.Base
     {
         public AppearanceObject Row { get; } = new AppearanceObject();
         public AppearanceObject OddRow { get; } = new AppearanceObject();
-        public AppearanceObject EvenRow { get; } = new AppearanceObject();
         public AppearanceObject FocusedRow { get; } = new AppearanceObject();
         public AppearanceObject FocusedCell { get; } = new AppearanceObject();
         public AppearanceObject SelectedRow { get; } = new AppearanceObject();
         public AppearanceObject HeaderPanel { get; } = new AppearanceObject();
         public AppearanceObject Empty { get; } = new AppearanceObject();
         public AppearanceObject GroupRow { get; } = new AppearanceObject();
-        public AppearanceObject FooterPanel { get; } = new AppearanceObject();
         public AppearanceObject HideSelectionRow { get; } = new AppearanceObject();
         public AppearanceObject Preview { get; } = new AppearanceObject();
     }
@@ -840,7 +820,6 @@ namespace DevExpress.XtraGrid.Views.Base
         public string DisplayText { get; set; }
         public int ListSourceRowIndex { get; }
         public int GroupRowHandle { get; }
-        public bool IsForGroupRow => false;
     }
     public delegate void CustomColumnDisplayTextEventHandler(object sender, CustomColumnDisplayTextEventArgs e);
 
@@ -878,7 +857,6 @@ namespace DevExpress.XtraGrid.Views.Base
         public int ListSourceRowIndex { get; }
         public object Value { get; set; }
         public bool IsGetData { get; }
-        public bool IsSetData => !IsGetData;
         public object Row { get; }
     }
     public delegate void CustomColumnDataEventHandler(object sender, CustomColumnDataEventArgs e);
@@ -888,7 +866,6 @@ namespace DevExpress.XtraGrid.Views.Base
     {
         public FilterControlEventArgs(Control filterControl) { FilterControl = filterControl; }
         public Control FilterControl { get; }
-        public bool ShowFilterEditor { get; set; } = true;
     }
     public delegate void FilterControlEventHandler(object sender, FilterControlEventArgs e);
 
@@ -993,14 +970,12 @@ namespace DevExpress.XtraGrid.Views.Grid
         public bool ShowDetailButtons { get; set; } = true;
         public bool ShowColumnHeaders { get; set; } = true;
         public bool ShowFooter { get; set; }
-        public bool ShowAutoFilterRow { get; set; }
         public bool ShowPreview { get; set; }
         public bool RowAutoHeight { get; set; }
         public bool ColumnAutoWidth { get; set; } = true;
         public bool EnableAppearanceOddRow { get; set; }
         public bool EnableAppearanceEvenRow { get; set; }
         public DefaultBoolean ShowVerticalLines { get; set; }
-        public DefaultBoolean ShowHorizontalLines { get; set; }
         public NewItemRowPosition NewItemRowPosition { get; set; }
         public GroupFooterShowMode GroupFooterShowMode { get; set; }
     }
@@ -1052,7 +1027,6 @@ namespace DevExpress.XtraGrid.Views.Grid
         public int FixedLineWidth { get; set; } = 2;
         public Form CustomizationForm { get; private set; }
         public int GroupCount => 0;
-        public string PreviewFieldName { get; set; }
         public event RowClickEventHandler RowClick;
         public event RowCellClickEventHandler RowCellClick;
         public event RowStyleEventHandler RowStyle;
@@ -1095,27 +1069,10 @@ namespace DevExpress.XtraGrid.Views.Grid
         public event ShowingPopupEditFormEventHandler ShowingPopupEditForm;
 
         public bool IsFindPanelVisible => IsFindPanelVisibleCore || OptionsFind.AlwaysVisible;
-        public void ShowFindPanel() { IsFindPanelVisibleCore = true; RaiseLayout(); }
-        public void HideFindPanel() { IsFindPanelVisibleCore = false; RaiseLayout(); }
         public bool IsGroupRow(int rowHandle) => rowHandle < 0 && rowHandle != GridControl.InvalidRowHandle && rowHandle > GridControl.AutoFilterRowHandle;
-        public int GetRowLevel(int rowHandle) => 0;
         public void ExpandAllGroups() { }
-        public void CollapseAllGroups() { }
         public Rectangle ViewRect => GridControl == null ? Rectangle.Empty : GridControl.ClientRectangle;
         public int[] GetSelectedCells() => GetSelectedRows();
-        public void ColumnsCustomization()
-        {
-            var f = new Form { Text = "Customization", Size = new Size(200, 300), StartPosition = FormStartPosition.CenterParent };
-            var lb = new CheckedListBox { Dock = DockStyle.Fill, CheckOnClick = true };
-            foreach (GridColumn c in Columns) if (c.OptionsColumn.ShowInCustomizationForm) lb.Items.Add(c, c.Visible);
-            lb.ItemCheck += (s, e) => ((GridColumn)lb.Items[e.Index]).Visible = e.NewValue == CheckState.Checked;
-            f.Controls.Add(lb);
-            f.FormClosed += (s, e) => { CustomizationForm = null; HideCustomizationForm?.Invoke(this, EventArgs.Empty); };
-            CustomizationForm = f;
-            ShowCustomizationForm?.Invoke(this, EventArgs.Empty);
-            f.Show(GridControl?.FindForm());
-        }
-        public void DestroyCustomization() => CustomizationForm?.Close();
 
         /// <summary>Which part of the grid lies at a point in grid client coordinates.</summary>
         public GridHitInfo CalcHitInfo(Point pt)
@@ -1422,11 +1379,8 @@ namespace DevExpress.XtraGrid.Views.Grid.ViewInfo
         public GridColumn Column { get; set; }
         public bool InRowCell => HitTest == GridHitTest.RowCell;
         public bool InRow => HitTest == GridHitTest.RowCell || HitTest == GridHitTest.Row || HitTest == GridHitTest.RowIndicator;
-        public bool InDataRow => InRow && RowHandle >= 0;
         public bool InColumn => HitTest == GridHitTest.Column;
         public bool InColumnPanel => HitTest == GridHitTest.Column || HitTest == GridHitTest.ColumnEdge;
-        public bool InGroupRow => false;
-        public bool InFilterPanel => HitTest == GridHitTest.FilterPanel;
         public bool IsValid => HitTest != GridHitTest.None;
     }
 

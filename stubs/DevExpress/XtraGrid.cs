@@ -122,17 +122,12 @@ namespace DevExpress.XtraGrid
         protected override void OnCreateControl() { base.OnCreateControl(); RaiseLoad(); }
         public void BeginUpdate() => updateCount++;
         public void EndUpdate() { if (updateCount > 0) updateCount--; if (updateCount == 0) mainView?.LayoutChanged(); }
-        public bool IsUpdateLocked => updateCount > 0;
         public void BeginInit() { }
         public void EndInit() { }
-        public bool IsPrintingAvailable => true;
-        public void ShowPrintPreview() => XtraPrinting.PrintHelper.ShowPreview(Grid);
-        public void ShowRibbonPrintPreview() => ShowPrintPreview();
         public void Print() => XtraPrinting.PrintHelper.Print(Grid);
         public void ExportToCsv(string filePath) => (mainView as ColumnView)?.ExportToText(filePath, ",");
         public void ExportToText(string filePath) => (mainView as ColumnView)?.ExportToText(filePath, "\t");
         public void ExportToXlsx(string filePath) => ExportToCsv(filePath);
-        public void ExportToXls(string filePath) => ExportToCsv(filePath);
         public void ExportToHtml(string filePath) => (mainView as ColumnView)?.ExportToHtml(filePath);
         internal void RaiseMouse(MouseEventArgs e, bool down) { if (down) OnMouseDown(e); else OnMouseUp(e); }
     }
@@ -181,7 +176,6 @@ namespace DevExpress.XtraGrid.Columns
     {
         public bool AllowFilter { get; set; } = true;
         public bool AllowAutoFilter { get; set; } = true;
-        public DefaultBoolean AllowFilterModeChanging { get; set; }
     }
 
     /// <summary>A column of a grid view bound to a field of the data source.</summary>
@@ -205,7 +199,6 @@ namespace DevExpress.XtraGrid.Columns
         public string Name { get; set; } = "";
         public string FieldName { get => fieldName; set { fieldName = value ?? ""; Changed(); } }
         public string Caption { get => caption; set { caption = value ?? ""; Changed(); } }
-        public string CustomizationCaption { get; set; }
         public string GetCaption() => caption.Length > 0 ? caption : SplitName(fieldName);
         static string SplitName(string s) => System.Text.RegularExpressions.Regex.Replace(s ?? "", "(?<=[a-z])(?=[A-Z])", " ");
         /// <summary>A visible column has a VisibleIndex of 0 or more; hiding sets it to -1.</summary>
@@ -251,7 +244,6 @@ namespace DevExpress.XtraGrid.Columns
         public FormatInfo DisplayFormat { get; } = new FormatInfo();
         public RepositoryItem ColumnEdit { get; set; }
         public DevExpress.XtraGrid.Views.Base.ShowButtonModeEnum ShowButtonMode { get; set; }
-        public RepositoryItem RealColumnEdit => ColumnEdit;
         public OptionsColumn OptionsColumn { get; } = new OptionsColumn();
         public OptionsColumnFilter OptionsFilter { get; } = new OptionsColumnFilter();
         public ColumnSortMode SortMode { get; set; }
@@ -263,11 +255,9 @@ namespace DevExpress.XtraGrid.Columns
         public string ToolTip { get; set; }
         public FixedStyle Fixed { get; set; }
         public UnboundColumnType UnboundType { get; set; }
-        public string UnboundExpression { get; set; }
         public string FilterString { get; set; }
         public AppearanceObject AppearanceCell { get; } = new AppearanceObject();
         public AppearanceObject AppearanceHeader { get; } = new AppearanceObject();
-        public bool IsSorted => sortOrder != ColumnSortOrder.None;
         /// <summary>The width that shows the caption and the widest cell text.</summary>
         public int GetBestWidth() => OwnerView == null ? width : OwnerView.CalcBestWidth(this);
         public void BestFit() => Width = GetBestWidth();

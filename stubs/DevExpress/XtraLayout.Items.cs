@@ -34,7 +34,6 @@ namespace DevExpress.XtraLayout
     public class SplitterItem : BaseLayoutItem
     {
         public SplitterItem() { TextVisible = false; }
-        public bool IsVertical { get; set; }
     }
 
     /// <summary>An item that holds a control (the base of LayoutControlItem); its ViewInfo reaches the layout

@@ -27,7 +27,6 @@ namespace DevExpress.XtraNavBar
         public DevExpress.XtraBars.ImageUri ImageUri { get; } = new DevExpress.XtraBars.ImageUri();
         public DevExpress.Utils.Svg.SvgImage SvgImage { get; set; }
         public SvgImageColorizationMode SvgImageColorizationMode { get; set; }
-        public Image SmallImage { get; set; }
         public Image LargeImage { get; set; }
     }
 
@@ -72,15 +71,11 @@ namespace DevExpress.XtraNavBar
     public class NavPaneOptions
     {
         public int ExpandedWidth { get; set; }
-        public bool ShowExpandButton { get; set; } = true;
-        public bool ShowOverflowPanel { get; set; } = true;
     }
 
     public class NavBarAppearances
     {
         public AppearanceObject Background { get; } = new AppearanceObject();
-        public AppearanceObject GroupHeader { get; } = new AppearanceObject();
-        public AppearanceObject GroupHeaderActive { get; } = new AppearanceObject();
         public AppearanceObject Item { get; } = new AppearanceObject();
     }
 

@@ -20,7 +20,6 @@ namespace DevExpress.XtraPrinting
         public PrintingSystem PrintingSystem { get; }
         public object Component { get; set; }
 
-        public void CreateDocument() { }
 
         public void ExportToPdf(string filePath)
         {

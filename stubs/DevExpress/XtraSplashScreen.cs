@@ -62,7 +62,6 @@ namespace DevExpress.XtraSplashScreen
         public static void CloseForm() => CloseForm(true);
 
         public void SetWaitFormCaption(string caption) { if (splashForm is XtraWaitForm.WaitForm w) w.SetCaption(caption); else if (splashForm != null) splashForm.Text = caption; splashForm?.Refresh(); }
-        public void SetWaitFormDescription(string description) { if (splashForm is XtraWaitForm.WaitForm w) w.SetDescription(description); splashForm?.Refresh(); }
         /// <summary>Passes a command to the wait form's ProcessCommand.</summary>
         public void SendCommand(Enum cmd, object arg) { if (splashForm is XtraWaitForm.WaitForm w) w.ProcessCommand(cmd, arg); splashForm?.Refresh(); }
         public static bool IsWaitFormShown => waitForm != null && !waitForm.IsDisposed && waitForm.Visible;

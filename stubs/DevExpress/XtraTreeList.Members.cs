@@ -36,9 +36,6 @@ namespace DevExpress.XtraTreeList
         internal TreeList Owner;
         DragNodesMode mode;
         public DragNodesMode DragNodesMode { get => mode; set { mode = value; if (Owner != null && value != DragNodesMode.None) Owner.AllowDrop = true; } }
-        public bool AcceptOuterNodes { get; set; }
-        public bool CanCloneNodesOnDrop { get; set; }
-        public DevExpress.Utils.DefaultBoolean ExpandNodeOnDrag { get; set; }
     }
 
     public partial class TreeList

@@ -36,7 +36,6 @@ namespace DevExpress.XtraTreeList
         public bool AllowRecursiveNodeChecking { get; set; }
         public bool Editable { get; set; } = true;
         public bool ReadOnly { get; set; }
-        public bool AllowExpandOnDblClick { get; set; } = true;
         public bool KeepSelectedOnClick { get; set; } = true;
         public bool AllowIndeterminateCheckState { get; set; }
         public bool AllowBoundCheckBoxesInVirtualMode { get; set; }
@@ -301,7 +300,6 @@ namespace DevExpress.XtraTreeList
         public TreeListOptionsSelection OptionsSelection { get; } = new TreeListOptionsSelection();
         public TreeListOptionsView OptionsView { get; } = new TreeListOptionsView();
         public object StateImageList { get => View.StateImageList; set => View.StateImageList = value as ImageList; }
-        public object SelectImageList { get => View.ImageList; set => View.ImageList = value as ImageList; }
         public int RowHeight { get => View.ItemHeight; set { if (value > 0) View.ItemHeight = value; } }
         public string KeyFieldName { get; set; } = "ID";
         public string ParentFieldName { get; set; } = "ParentID";

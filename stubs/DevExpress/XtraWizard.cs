@@ -30,13 +30,11 @@ namespace DevExpress.XtraWizard
 
     public class WelcomeWizardPage : BaseWizardPage
     {
-        public string IntroductionText { get; set; } = "";
         public string ProceedText { get; set; } = "";
     }
 
     public class CompletionWizardPage : BaseWizardPage
     {
-        public string FinishText { get; set; } = "";
         public string ProceedText { get; set; } = "";
     }
 

@@ -41,7 +41,6 @@ namespace System.Data.OleDb
 
         public override void Cancel() { }
         public override void Prepare() { }
-        public void ResetCommandTimeout() => _timeout = 30;
 
         public new OleDbParameter CreateParameter() => new OleDbParameter();
         protected override DbParameter CreateDbParameter() => CreateParameter();
@@ -125,7 +124,6 @@ namespace System.Data.OleDb
         public override int GetInt32(int ordinal) => Convert.ToInt32(_inner.GetValue(ordinal));
         public override long GetInt64(int ordinal) => Convert.ToInt64(_inner.GetValue(ordinal));
         public override string GetString(int ordinal) => Convert.ToString(_inner.GetValue(ordinal));
-        public TimeSpan GetTimeSpan(int ordinal) => (TimeSpan)_inner.GetValue(ordinal);
         public override IEnumerator GetEnumerator() => new DbEnumerator(this, (_behavior & CommandBehavior.CloseConnection) != 0);
 
         private static T Guard<T>(Func<T> f)

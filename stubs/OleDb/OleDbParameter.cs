@@ -52,7 +52,6 @@ namespace System.Data.OleDb
         }
 
         public override void ResetDbType() => _type = null;
-        public void ResetOleDbType() => _type = null;
         public override string ToString() => ParameterName;
         object ICloneable.Clone() => MemberwiseClone();
 

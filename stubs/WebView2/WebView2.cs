@@ -34,7 +34,6 @@ namespace Microsoft.Web.WebView2.Core
 
     public class CoreWebView2SourceChangedEventArgs : EventArgs
     {
-        public bool IsNewDocument { get; set; } = true;
     }
 
     public class CoreWebView2WebMessageReceivedEventArgs : EventArgs
@@ -88,7 +87,6 @@ namespace Microsoft.Web.WebView2.WinForms
     public class CoreWebView2CreationProperties
     {
         public string UserDataFolder { get; set; }
-        public string BrowserExecutableFolder { get; set; }
         public string Language { get; set; }
     }
 
