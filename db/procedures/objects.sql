@@ -6,15 +6,17 @@
 
 -- ===== Associations (Client) =====
 
--- A client with the names its loads join in (manager, unit count, the master AP GL setting):
+-- A client with the names its loads join in (manager, unit and common area counts, the master AP GL
+-- setting, IsRentalClient: the client's main module):
 -- the row that Client's constructor and LoadFull read.
 DROP VIEW IF EXISTS ClientDetail CASCADE;
 CREATE VIEW ClientDetail AS
   SELECT c.*,
          (SELECT trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')) FROM Employees e WHERE e.EmployeeID = c.ManagerID) AS ManagerName,
          (SELECT count(*)::integer FROM Units u WHERE u.ClientID = c.ClientID AND NOT u.IsDeleted) AS UnitCount,
-         0 AS CommonAreaCount,
-         NULL::text AS MasterAPGLSetting
+         (SELECT count(*)::integer FROM CommonAreas a WHERE a.ClientID = c.ClientID AND NOT a.IsDeleted) AS CommonAreaCount,
+         (SELECT m.APGLSettingID::text FROM MgmtCoSettings m WHERE NOT m.IsDeleted ORDER BY m.MgmtCoID LIMIT 1) AS MasterAPGLSetting,
+         c.MainModule AS IsRentalClient
   FROM Clients c;
 
 -- Client lists (ucVendorInfo, frmAPPSchedulerSettings, frmTemplatesCE): "EXEC LoadClients <UserID>, <DivisionID>"

@@ -1749,11 +1749,12 @@ $$;
 CREATE OR REPLACE FUNCTION LoadCheckSettings() RETURNS TABLE (CheckSettingID integer, ClientID integer, Name text, DisplayName text, IsDefault boolean, AccountID integer)
 LANGUAGE sql STABLE AS $$ SELECT s.CheckSettingID, s.ClientID, s.Name, s.Name, s.IsDefault, 0 FROM CheckSettings s WHERE NOT s.IsDeleted ORDER BY s.Name $$;
 
--- Many forms: "EXEC LoadAssignedClients <UserID>" -> the associations the user works with.
+-- Many forms: "EXEC LoadAssignedClients <UserID>" -> the associations the user works with (not deleted).
 CREATE OR REPLACE FUNCTION LoadAssignedClients(UserID integer) RETURNS TABLE (ClientID integer, ClientName varchar, ClientCode varchar, Inactive boolean,
   CategoryID integer, Category varchar, VendorID integer, Vendor varchar)
 LANGUAGE sql STABLE AS $$
-  SELECT c.ClientID, c.ClientName, c.ClientCode, false, 0, NULL::varchar, 0, NULL::varchar FROM Clients c ORDER BY c.ClientName
+  SELECT c.ClientID, c.ClientName, c.ClientCode, c.InActive, 0, NULL::varchar, 0, NULL::varchar
+  FROM rprt_assigned_clients($1) a JOIN Clients c ON c.ClientID = a.ClientID ORDER BY c.ClientName
 $$;
 
 -- frmAccountNotes, LeaseProfile, 056: "EXEC LoadCombinedNotes <UnitAccountID>, <UnitID>, <filter>" -> the notes of the
