@@ -17,6 +17,11 @@ Public Class BuildParam
         Return p
     End Function
 
+    ''' <summary>An input parameter of the given size (the form the bank's save and others call).</summary>
+    Public Shared Function BuildParam(ByVal type As OleDbType, ByVal value As Object, ByVal name As String, ByVal size As Integer) As OleDbParameter
+        Return BuildParam(type, value, name, ParameterDirection.Input, size)
+    End Function
+
     ''' <summary>The same for a SQL Server parameter.</summary>
     Public Shared Function BuildSQLParam(ByVal type As SqlDbType, ByVal value As Object, ByVal name As String, Optional ByVal direction As ParameterDirection = ParameterDirection.Input, Optional ByVal size As Integer = 0) As SqlParameter
         Dim p As New SqlParameter(name, type)

@@ -95,6 +95,10 @@ Friend Module BuildParamCall
         Public Function BuildParam(ByVal type As OleDbType, ByVal value As Object, ByVal name As String, Optional ByVal direction As ParameterDirection = ParameterDirection.Input, Optional ByVal size As Integer = 0) As OleDbParameter
             Return AlmeVo.BuildParam.BuildParam(type, value, name, direction, size)
         End Function
+        ' The bank's save gives the size in fourth place: an input parameter of that size.
+        Public Function BuildParam(ByVal type As OleDbType, ByVal value As Object, ByVal name As String, ByVal size As Integer) As OleDbParameter
+            Return AlmeVo.BuildParam.BuildParam(type, value, name, size)
+        End Function
         Public Function BuildSQLParam(ByVal type As SqlDbType, ByVal value As Object, ByVal name As String, Optional ByVal direction As ParameterDirection = ParameterDirection.Input, Optional ByVal size As Integer = 0) As SqlClient.SqlParameter
             Return AlmeVo.BuildParam.BuildSQLParam(type, value, name, direction, size)
         End Function

@@ -1,0 +1,26 @@
+Imports Xunit
+
+' Ledger jobs of issue 32 (banks, batch numbers) through the program's own classes, on the sample book.
+Public Class LedgerJobTests5
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private ReadOnly mData As CaliberData.Data
+
+    Public Sub New(db As LocalDatabase)
+        mData = db.Data
+        Common_Objects.Globals.DT = mData
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+    End Sub
+
+    ' A new bank (Bank Management's Save): its name, address and routing number are stored, and it gets its ID.
+    <Fact>
+    Public Sub NewBank_IsSaved_WithItsTextFields()
+        Dim b As New Common_Objects.Bank With {.Name = "Cascade Savings", .City = "Eugene", .State = "OR", .Zip = "97401", .CheckRoutingNumber = "123000022", .ShortName = "CSB"}
+        Dim er As String = ""
+        Assert.True(b.Save(er), er)
+        Assert.True(b.BankID > 0)
+        Dim ds As New DataSet
+        Assert.True(mData.SelectFill("SELECT Name, City, RoutingNumber, ShortName FROM Banks WHERE BankID = " & b.BankID, "B", ds, er), er)
+        Assert.Equal({"Cascade Savings", "Eugene", "123000022", "CSB"}, ds.Tables("B").Rows(0).ItemArray.Select(Function(v) CStr(v)).ToArray())
+    End Sub
+End Class
