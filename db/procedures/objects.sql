@@ -6,15 +6,17 @@
 
 -- ===== Associations (Client) =====
 
--- A client with the names its loads join in (manager, unit count, the master AP GL setting):
+-- A client with the names its loads join in (manager, unit and common area counts, the master AP GL
+-- setting, IsRentalClient: the client's main module):
 -- the row that Client's constructor and LoadFull read.
 DROP VIEW IF EXISTS ClientDetail CASCADE;
 CREATE VIEW ClientDetail AS
   SELECT c.*,
          (SELECT trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')) FROM Employees e WHERE e.EmployeeID = c.ManagerID) AS ManagerName,
          (SELECT count(*)::integer FROM Units u WHERE u.ClientID = c.ClientID AND NOT u.IsDeleted) AS UnitCount,
-         0 AS CommonAreaCount,
-         NULL::text AS MasterAPGLSetting
+         (SELECT count(*)::integer FROM CommonAreas a WHERE a.ClientID = c.ClientID AND NOT a.IsDeleted) AS CommonAreaCount,
+         (SELECT m.APGLSettingID::text FROM MgmtCoSettings m WHERE NOT m.IsDeleted ORDER BY m.MgmtCoID LIMIT 1) AS MasterAPGLSetting,
+         c.MainModule AS IsRentalClient
   FROM Clients c;
 
 -- Client lists (ucVendorInfo, frmAPPSchedulerSettings, frmTemplatesCE): "EXEC LoadClients <UserID>, <DivisionID>"
@@ -685,7 +687,7 @@ BEGIN
 END $$;
 
 -- Bank: "savebank" (@NewID out) adds or changes a row of Banks.
-CREATE OR REPLACE FUNCTION savebank(p_bankid integer, p_name varchar, p_branch varchar, p_address1 varchar, p_address2 varchar, p_city varchar, p_state varchar, p_zip varchar, p_country varchar, p_couponsettingid integer, p_remitaddress1 varchar, p_remitaddress2 varchar, p_remitcity varchar, p_remitstate varchar, p_remitzip varchar, p_remitcountry varchar, p_mgmtcoid varchar, p_routingnumber varchar, p_depositroutingnumber varchar, p_contact varchar, p_office varchar, p_mobile varchar, p_fax varchar, p_branchidentifier varchar, p_fractional varchar, p_lockboxtype integer, p_customfileid integer, p_ppoutputtype integer, p_scanlinetype integer, p_removetacctextension integer, p_unbalancedach boolean, p_usecheckaltintegration boolean, p_altdestinationroutingnumber varchar, p_achcompanyidtype integer, p_useadvancedintegration integer, p_ppbibebcompanyid varchar, p_ppbiapicode varchar, p_ppbipwd varchar, p_nopositivepay boolean, p_elmeniamgmtcoauthkey varchar, p_bankformatid integer, p_cabmohuname varchar, p_cabmohpword varchar, p_userid integer, p_in_integrationpartnerid integer, p_in_integrationpartnerid_2 integer, p_in_manuallockboxtaskagentjobid integer, p_in_manuallockboxtaskagentjobid_2 integer, p_in_taskagentcredentialid integer, p_in_taskagentcredentialid_2 integer, p_usenachawebheader boolean, p_shortname varchar, OUT NewID integer)
+CREATE OR REPLACE FUNCTION savebank(p_bankid integer, p_name varchar, p_branch varchar, p_address1 varchar, p_address2 varchar, p_city varchar, p_state varchar, p_zip varchar, p_country varchar, p_couponsettingid integer, p_remitaddress1 varchar, p_remitaddress2 varchar, p_remitcity varchar, p_remitstate varchar, p_remitzip varchar, p_remitcountry varchar, p_mgmtcoid varchar, p_routingnumber varchar, p_depositroutingnumber varchar, p_contact varchar, p_office varchar, p_mobile varchar, p_fax varchar, p_branchidentifier varchar, p_fractional varchar, p_lockboxtype integer, p_customfileid integer, p_ppoutputtype integer, p_scanlinetype integer, p_removetacctextension integer, p_unbalancedach boolean, p_usecheckaltintegration boolean, p_altdestinationroutingnumber varchar, p_achcompanyidtype integer, p_useadvancedintegration integer, p_ppbibebcompanyid varchar, p_ppbiapicode varchar, p_ppbipwd varchar, p_nopositivepay boolean, p_elmeniamgmtcoauthkey varchar, p_bankformatid integer, p_cabmohuname varchar, p_cabmohpword varchar, p_userid integer, p_in_integrationpartnerid integer, p_in_manuallockboxtaskagentjobid integer, p_in_taskagentcredentialid integer, p_usenachawebheader boolean, p_shortname varchar, OUT NewID integer)
 LANGUAGE plpgsql AS $$
 BEGIN
   IF coalesce(p_bankid, 0) > 0 THEN
