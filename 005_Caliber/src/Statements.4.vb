@@ -435,10 +435,10 @@ Partial Public Class Statements
 						ACHMessage = tAch.TotalHeight
 					End If
 
-					' The QR code is drawn only for non-ACH accounts. ACHMessage is always 0 at
-					' this point, so the code sits 10pt below the due-date box and 5pt in from its
-					' left edge.
-					If bACHAccount = False Then
+					' The QR code is drawn only for non-ACH accounts, and not on a test page (it has no
+					' transaction data). ACHMessage is always 0 at this point, so the code sits 10pt
+					' below the due-date box and 5pt in from its left edge.
+					If bACHAccount = False And btestMode = False Then
 
 						ACHMessage += 10
 						GenerateQRCode(myDoc, writer, ds, pQRRequest, sAcctNumber, myDoc.PageSize.Width - myDoc.RightMargin - ProcessDateAndMemberNumber.TotalWidth + 5,

@@ -1086,15 +1086,24 @@ RETURNS SETOF Banks LANGUAGE sql STABLE AS $$
 $$;
 
 -- The association's coupon and late-fee settings (its lockbox code: that of its lockbox
--- payment posting code).
+-- payment posting code), its statement settings and its coupon output codes (ClientCouponSettings).
+DROP FUNCTION IF EXISTS LoadClientCouponSettings(integer);
 CREATE OR REPLACE FUNCTION LoadClientCouponSettings(ClientID integer)
 RETURNS TABLE (ClientID integer, ClientCode varchar, LockboxCode varchar, StatementLateDays integer, StatementLateFee numeric,
-               StatementLateFeePercentage numeric, StatementLateFeeType integer, VPC varchar)
+               StatementLateFeePercentage numeric, StatementLateFeeType integer, VPC varchar, UseDefaultStatementSettings boolean,
+               ZeroBalanceStatements boolean, ACHStatements boolean, StatementFrequency integer, StatementDay integer,
+               ClientCouponCode varchar, ClientVendorCode varchar, ClientCouponMailCode integer, BACClientCode varchar, BACClientSuffix varchar,
+               BACIncludeTransAccount boolean)
 LANGUAGE sql STABLE AS $$
   SELECT c.ClientID, c.ClientCode,
          (SELECT p.LockboxCode FROM PostingCodes p WHERE p.ClientID = c.ClientID AND p.LockBoxFlag AND NOT p.IsDeleted ORDER BY p.PostingCodeID LIMIT 1),
-         c.StatementLateDays, c.StatementLateFee, c.StatementLateFeePercentage, c.StatementLateFeeType, c.ClientCode
-  FROM Clients c WHERE c.ClientID = $1
+         c.StatementLateDays, c.StatementLateFee, c.StatementLateFeePercentage, c.StatementLateFeeType, c.ClientCode,
+         COALESCE(c.UseDefaultStatementSettings, true), COALESCE(c.ZeroBalanceStatements, false), COALESCE(c.ACHStatements, false),
+         COALESCE(c.StatementFrequency, 0), COALESCE(c.StatementDay, 1), s.ClientCouponCode, s.ClientVendorCode, COALESCE(s.ClientCouponMailCode, 0),
+         s.BACClientCode, s.BACClientSuffix, COALESCE(s.BACIncludeTransAccount, false)
+  FROM Clients c LEFT JOIN LATERAL (SELECT * FROM ClientCouponSettings x WHERE x.ClientID = c.ClientID AND NOT COALESCE(x.IsDeleted, false)
+                                    ORDER BY x.ID DESC LIMIT 1) s ON true
+  WHERE c.ClientID = $1
 $$;
 
 -- The contacts of an account a statement goes to, with their mail / email choices for

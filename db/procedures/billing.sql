@@ -681,12 +681,25 @@ LANGUAGE sql AS $$
   ORDER BY ua.AccountNumber;
 $$;
 
--- frmBilling (@ClientID): the client's accounts with their owners and addresses (as LoadAccountsOwnersAddresses).
+-- frmBilling (@ClientID): the client's accounts with their owners and addresses (as LoadAccountsOwnersAddresses), with
+-- the primary owner's display and last name, the prior account number, the unit number and the address sorted by street.
+DROP FUNCTION IF EXISTS BillingAccountsOwnersAddresses(integer);
 CREATE OR REPLACE FUNCTION BillingAccountsOwnersAddresses(p_ClientID integer)
 RETURNS TABLE (UnitAccountID integer, UnitID integer, GroupID integer, ClientID integer, AccountNumber varchar, Owner varchar, OwnerID integer,
-               Address varchar, IsCurrent boolean, AccountingHold boolean, Hold boolean, RentalClient boolean)
+               Address varchar, IsCurrent boolean, AccountingHold boolean, Hold boolean, RentalClient boolean,
+               PrimaryOwnerDisplayName varchar, PriorAccountNumber varchar, UnitNumber varchar, SortAddress varchar, LastName1 varchar)
 LANGUAGE sql AS $$
-  SELECT * FROM LoadAccountsOwnersAddresses(p_ClientID);
+  SELECT o.UnitAccountID, o.UnitID, o.GroupID, o.ClientID, o.AccountNumber, COALESCE(o.Owner, c.DisplayName)::varchar, COALESCE(c.ContactID, 0),
+         o.Address, o.IsCurrent, o.AccountingHold, o.Hold, o.RentalClient, COALESCE(c.DisplayName, o.Owner, '')::varchar,
+         ua.PriorAccountNumber::varchar, u.UnitNumber::varchar,
+         (regexp_replace(COALESCE(u.Address1, ''), '^[0-9]+\s*', '') || ' ' || lpad(substring(COALESCE(u.Address1, '') from '^[0-9]+'), 10, '0')
+          || ' ' || COALESCE(u.UnitNumber, ''))::varchar,
+         COALESCE(c.LastName1, c.LastName, '')::varchar
+  FROM LoadAccountsOwnersAddresses(p_ClientID) o JOIN UnitAccounts ua ON ua.UnitAccountID = o.UnitAccountID LEFT JOIN Units u ON u.UnitID = o.UnitID
+  LEFT JOIN LATERAL (SELECT ct.* FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID
+                     WHERE l.UnitAccountID = o.UnitAccountID AND NOT COALESCE(l.IsDeleted, false)
+                     ORDER BY l.IsPrimary DESC, l.ContactID LIMIT 1) c ON true
+  ORDER BY o.AccountNumber;
 $$;
 
 -- AccountingRequest.Save: (@AccountingRequestID or 0, text, type, date, client, unit, unit account, AR transaction,

@@ -1,0 +1,77 @@
+Imports System.Reflection
+Imports Xunit
+
+' Receivables and billing (issue 32) on the sample book, through the program's own forms and classes,
+' behind the edition check: association 1 'Willow Creek HOA' (homes WCH-0001..0003, accounts 1-3),
+' association 2 'Harbor View Rentals'.
+Public Class Issue32ReceivablesTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Caliber.Globals.DT = mDB.Data
+        Common_Objects.Globals.DT = mDB.Data
+        GetType(Delinquency.Delinquency).Assembly.GetType("Delinquency.Globals").GetField("_mDT", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, mDB.Data)
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+        Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
+        Caliber.Globals.gDepositSettings = New Common_Objects.DepositSettings()
+        Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+        Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(New Common_Objects.Client(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1) With {.ClientID = 1})
+    End Sub
+
+    Private Function Scalar(sql As String) As Object
+        Dim ds As New DataSet, er As String = ""
+        Assert.True(mDB.Data.SelectFill(sql, "S", ds, er), er)
+        Return ds.Tables("S").Rows(0)(0)
+    End Function
+
+    Private Shared Function Member(o As Object, name As String) As Object
+        Return o.GetType().GetField(name, Any).GetValue(o)
+    End Function
+
+    Private Shared Function Invoke(o As Object, name As String, ParamArray args As Object()) As Object
+        Return o.GetType().GetMethod(name, Any).Invoke(o, args)
+    End Function
+
+    ' Billing entry (frmBilling): a charge entered for two homes, once their association is picked
+    ' (which loads its owners, codes and accounts), is posted to both homes' ledgers.
+    <Fact>
+    Public Sub BillingEntry_OfTwoHomes_PostsACharge()
+        Caliber.Globals.gCore.LoadStubs()
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmBilling(False, 600, 900, 0, 0)
+                        Invoke(f, "BuildSource")
+                        Dim er As String = ""
+                        Dim args As Object() = {1, er}
+                        Assert.True(CBool(Invoke(f, "LoadClientChildren", args)), CStr(args(1)))
+                        Dim master = CType(Member(f, "mDSClients"), DataSet).Tables("Master")
+                        For Each account In {2, 3}
+                            Dim r = master.NewRow()
+                            r("Client Name") = 1 : r("Account #") = account : r("Transaction Account") = 2 : r("Posting Code") = 2
+                            r("Posting Date") = New Date(2026, 2, 10) : r("Description") = "Pool key" : r("Amount") = 40D
+                            master.Rows.Add(r)
+                        Next
+                        Invoke(f, "PostEntriesGroupedThreaded")
+                    End Using
+                End Sub)
+        Assert.Equal(2L, CLng(Scalar("SELECT count(*) FROM ARTransactions WHERE Description = 'Pool key' AND Amount = 40 AND UnitAccountID IN (2, 3)")))
+    End Sub
+
+    ' Statement layouts (FrmStatementLayout, Print Test Statement): the test page, made with no
+    ' statement data, is written as a PDF to the user's statements folder.
+    <Fact>
+    Public Sub StatementLayout_PrintsATestStatement()
+        Dim folder As String = StaticObjects.Classes.UnifiedUserSettingsPath.gUnifiedUserSettingsPath & "Statements"
+        Dim before As Integer = If(IO.Directory.Exists(folder), IO.Directory.GetFiles(folder, "statement*.pdf").Length, 0)
+        Sta.Run(Sub()
+                    Using f As New Caliber.FrmStatementLayout()
+                        Invoke(f, "btnTest_Click", Nothing, EventArgs.Empty)
+                    End Using
+                End Sub)
+        Assert.Equal(before + 1, IO.Directory.GetFiles(folder, "statement*.pdf").Length)
+    End Sub
+
+End Class
