@@ -645,3 +645,69 @@ SELECT InvoiceID, '2026-02-01', 'February grounds maintenance', 1, 300, 300, 8, 
 -- ClientCloner's copy of a client makes it (the contacts query joins ClientDetails cd; the homeowner field codes'
 -- sources above name its cn the contact, u its home, ua its account).
 INSERT INTO ClientDetails (ClientID) SELECT c.ClientID FROM Clients c WHERE NOT EXISTS (SELECT 1 FROM ClientDetails d WHERE d.ClientID = c.ClientID);
+
+-- Receivables and billing (issue 32): coupon settings of both associations (frmRunCoupons, statements); the operating cash
+-- accounts draft homeowner ACH and Tom Baker (WCH-0003) and Priya Shah (HVR-0101) draft by ACH as Ana Silva does; the
+-- lockbox import type's destination columns and a lockbox import definition of First Community Bank (a comma-separated
+-- file: account number, amount, check number, date); a delinquency process with two stages and their late fees, and an
+-- interest process, for Willow Creek HOA.
+INSERT INTO ClientCouponSettings (ClientID, ClientCouponTypeID, ClientCouponCode, ClientVendorCode, ClientCouponMailCode, BACClientCode, BACClientSuffix,
+                                  Message1, Message2, ModifiedBy, LastModified) VALUES
+  (1, 1, 'WCH', 'V01', 1, 'WCH', '01', 'Thank you for your payment', 'Dues are due on the 1st', 1, '2026-01-02'),
+  (2, 1, 'HVR', 'V01', 1, 'HVR', '01', 'Thank you for your payment', 'Dues are due on the 1st', 1, '2026-01-02');
+UPDATE Accounts SET ACHAccount = true, ACHCompanyIDString = '1' || replace(c.EIN, '-', '') FROM Clients c
+WHERE c.ClientID = Accounts.ClientID AND Accounts.AccountNumber = '1000';
+INSERT INTO ACHDefinitions (UnitAccountID, Name, ContactID, AccountType, RoutingNumber, AccountNumber, BankName) VALUES
+  (3, 'Tom Baker checking', 3, 0, '123000848', '000333444', 'Springfield Savings'),
+  (4, 'Priya Shah checking', 4, 0, '321000021', '000555666', 'Coastal Savings Bank');
+INSERT INTO ACHPaymentPlans (UnitAccountID, ACHDefinitionID, Name, IsManual, ManualAmount, PaymentPlanType, TAcctID, StartDate)
+SELECT d.UnitAccountID, d.ACHDefinitionID, 'Dues', true, CASE WHEN d.UnitAccountID = 3 THEN 150 ELSE 200 END, 0,
+       CASE WHEN d.UnitAccountID = 3 THEN 1 ELSE 3 END, '2026-01-01'
+FROM ACHDefinitions d WHERE d.UnitAccountID IN (3, 4);
+
+INSERT INTO ImportTypes (ImportTypeName, TableName, IdentityField, ImportTypeEnum) VALUES ('Lockbox', 'ARTransactions', 'ARTransactionID', 1);
+INSERT INTO ImportParameters (ImportTypeID, ImportTable, ImportColumnName, ImportColDisplayName, DataType, DisplayOrder, IsRequired, IsCombo,
+                              ComboTable, ComboTableIDField, ComboTableDataField)
+SELECT t.ImportTypeID, 'ARTransactions', p.ColumnName, p.DisplayName, p.DataType, p.DisplayOrder, p.IsRequired, p.IsCombo, p.ComboTable, p.IDField, p.DataField
+FROM ImportTypes t CROSS JOIN (VALUES
+  ('AccountNumber', 'Account Number', 1, 1, true, true, 'UnitAccounts', 'UnitAccountID', 'AccountNumber'),
+  ('CreditAmount', 'Amount', 3, 2, true, false, NULL, NULL, NULL),
+  ('RefNumber', 'Check Number', 0, 3, false, false, NULL, NULL, NULL),
+  ('PostingDate', 'Posting Date', 2, 4, false, false, NULL, NULL, NULL),
+  ('Description', 'Description', 0, 5, false, false, NULL, NULL, NULL)) AS p(ColumnName, DisplayName, DataType, DisplayOrder, IsRequired, IsCombo, ComboTable, IDField, DataField)
+WHERE t.ImportTypeEnum = 1;
+INSERT INTO ImportDefinitions (DefinitionName, ImportTypeEnum, LockboxTAccountID, LockboxPostingCodeID, CreatedBy, DefinitionBlob)
+SELECT 'First Community Bank Lockbox', 1, 1, 3, 1, convert_to(
+  '<ImportProcess><Properties><ProcessName>First Community Bank Lockbox</ProcessName><ExcelPath></ExcelPath><ImportTypeID>' || t.ImportTypeID ||
+  '</ImportTypeID><ImportTypeEnum>1</ImportTypeEnum><mChkImportAll>True</mChkImportAll><mChkImportSpecific>False</mChkImportSpecific>' ||
+  '<mChkIncludesHeader>True</mChkIncludesHeader><mChkIgnoreLastRows>False</mChkIgnoreLastRows><mNDEndingRow>0</mNDEndingRow><mNDHeaderRow>1</mNDHeaderRow>' ||
+  '<mNDFirstDataRow>2</mNDFirstDataRow><mNDStartingRow>0</mNDStartingRow><mNDIgnoreLastRowCount>0</mNDIgnoreLastRowCount><mRDOInsertOnly>True</mRDOInsertOnly>' ||
+  '<mRDOAllowUpdate>False</mRDOAllowUpdate><mRDOInsertAny>False</mRDOInsertAny></Properties><DestColumns>' ||
+  '<Column><ColumnName>AccountNumber</ColumnName><SourceCols><SourceColName>Account</SourceColName></SourceCols></Column>' ||
+  '<Column><ColumnName>CreditAmount</ColumnName><SourceCols><SourceColName>Amount</SourceColName></SourceCols></Column>' ||
+  '<Column><ColumnName>RefNumber</ColumnName><SourceCols><SourceColName>Check</SourceColName></SourceCols></Column>' ||
+  '<Column><ColumnName>PostingDate</ColumnName><SourceCols><SourceColName>Date</SourceColName></SourceCols></Column>' ||
+  '</DestColumns></ImportProcess>', 'UTF8')
+FROM ImportTypes t WHERE t.ImportTypeEnum = 1;
+INSERT INTO ImportLinkToBank (ImportDefID, BankID) SELECT d.ImportDefinitionID, 1 FROM ImportDefinitions d WHERE d.DefinitionName = 'First Community Bank Lockbox';
+
+INSERT INTO DelinquencyFeeTypes (FeeTypeName) VALUES ('Late Fee'), ('Collection Fee');
+INSERT INTO NotificationProcesses (ProcessName, ProcessType, IsDefaultProcess, TAcctID, ClientID) VALUES ('Standard Collections', 1, true, 1, 0);
+INSERT INTO DelinquencyProcesses (ProcessID, ProcessName, ProcessType, DaysToStartProcess, MinimumBalance, MaximumBalance, GroupTransactions,
+                                  SingleStepProcess, CombineFees, ClientID, ProcessOrder)
+SELECT p.ProcessID, p.ProcessName, 1, 30, 25, 0, true, false, false, 0, 1 FROM NotificationProcesses p WHERE p.ProcessName = 'Standard Collections';
+DO $$ BEGIN PERFORM setval(pg_get_serial_sequence('DelinquencyProcesses', 'processid'), (SELECT max(ProcessID) FROM DelinquencyProcesses)); END $$;
+INSERT INTO DelinquencyStages (ProcessID, StageName, StageCode, DisplayOrder, MasterDisplayOrder, FollowUpDays, AssessFine)
+SELECT p.ProcessID, s.Name, s.Code, s.DisplayOrder, s.DisplayOrder, 30, true
+FROM NotificationProcesses p CROSS JOIN (VALUES ('Reminder', 'REM', 1), ('Demand Letter', 'DEM', 2)) AS s(Name, Code, DisplayOrder)
+WHERE p.ProcessName = 'Standard Collections';
+INSERT INTO DelinquencyStageFees (StageID, ProcessID, Description, Amount, Percentage, PercentageAmount, FeeTypeID, OptionalItem, PostingCodeID)
+SELECT s.StageID, s.ProcessID, s.StageName || ' fee', CASE WHEN s.DisplayOrder = 1 THEN 25 ELSE 50 END, false, 0,
+       (SELECT f.FeeTypeID FROM DelinquencyFeeTypes f WHERE f.FeeTypeName = CASE WHEN s.DisplayOrder = 1 THEN 'Late Fee' ELSE 'Collection Fee' END), false, 2
+FROM DelinquencyStages s JOIN NotificationProcesses p ON p.ProcessID = s.ProcessID AND p.ProcessName = 'Standard Collections';
+INSERT INTO LinkClientPCtoDelinquencyProcess (DelinquencyProcessID, ClientID, PostingCodeID)
+SELECT p.ProcessID, 1, 2 FROM NotificationProcesses p WHERE p.ProcessName = 'Standard Collections';
+INSERT INTO LinkClientPCtoDelinquencyFeeType (FeeTypeID, ClientID, PostingCodeID) SELECT f.FeeTypeID, 1, 2 FROM DelinquencyFeeTypes f;
+INSERT INTO InterestProcesses (ClientID, ProcessName, ProcessDescription, PostingCodeID, LateDayCount, Percentage, Interval, CostCenterOption, CostCenterID, CreatedBy)
+VALUES (1, 'Past-due interest', '18% a year on assessments 30 days late', 2, 30, 18, 2, 0, 1, 1);
+INSERT INTO InterestProcess_PostingCodes (InterestProcessID, PostingCodeID) SELECT p.ProcessID, 1 FROM InterestProcesses p WHERE p.ProcessName = 'Past-due interest';

@@ -1207,7 +1207,7 @@ $$;
 
 -- frmBankManagement (pre-notes and NACHA files), frmMain (ACH runs): "EXEC GetACHClientsPerBank bankID" -> the clients with active
 -- recurring automatic payment plans drafted through the bank, with their EIN, ACH company ID, bank account number and plan count,
--- the bank's stored ACH activation value (Active) and whether the client is a training client.
+-- the client's own activation value (Clients.Active, as Client.Save writes it) and whether the client is a training client.
 CREATE OR REPLACE FUNCTION GetACHClientsPerBank(p_BankID integer)
 RETURNS TABLE (ClientID integer, ClientName varchar, EIN varchar, ACHDescription varchar, ACHCompanyID varchar, BankAccountNumber varchar,
                FromWeb boolean, ACHCount integer, Active text, IsTrainingClient boolean)
@@ -1216,7 +1216,7 @@ LANGUAGE sql AS $$
          (SELECT a.BankAccountNumber::varchar FROM Accounts a WHERE a.ClientID = p.ClientID AND a.BankID = p_BankID AND NOT COALESCE(a.IsDeleted, false)
           ORDER BY COALESCE(a.ACHAccount, false) DESC, a.AccountID LIMIT 1),
          COALESCE(p.FromWeb, false), count(*)::integer,
-         (SELECT b.ACHClientsActive FROM Banks b WHERE b.BankID = p_BankID),
+         (SELECT c.Active::text FROM Clients c WHERE c.ClientID = p.ClientID),
          COALESCE((SELECT c.IsTrainingClient FROM Clients c WHERE c.ClientID = p.ClientID), false)
   FROM ach_plans(p_BankID, NULL, 0) p
   GROUP BY p.ClientID, p.ClientName, p.EIN, p.ACHDescription, p.ACHCompanyID, COALESCE(p.FromWeb, false)

@@ -1831,7 +1831,7 @@ LANGUAGE sql STABLE AS $$
   SELECT p.PaymentID, c.ClientID, c.ClientName::varchar, c.EIN::varchar, p.PayeeID, p.PayeeType, p.PayeeName::varchar, p.Amount::numeric, p.PaymentDate,
     v.ACHRoutingNumber::varchar, v.ACHAccountNumber::varchar, COALESCE(NULLIF(v.CheckDisplayName::text, ''), p.PayeeName::text)::varchar,
     COALESCE(NULLIF(v.VendorCode::text, ''), p.PayeeID::text)::varchar, a.ACHCompanyIDString::varchar, a.BankAccountNumber::varchar
-  FROM Payments p JOIN Accounts a ON a.AccountID = p.AccountID AND a.BankID = $1
+  FROM Payments p JOIN Accounts a ON a.AccountID = p.PaymentGLAccountID AND a.BankID = $1
   JOIN Clients c ON c.ClientID = p.ClientID
   LEFT JOIN Vendors v ON p.PayeeType = 14 AND v.VendorID = p.PayeeID
   WHERE p.PaymentType = 7 AND NOT p.IsDeleted AND NOT COALESCE(p.Voided, false) AND p.PaymentDate < $2 + interval '1 day'

@@ -74,4 +74,41 @@ Public Class Issue32ReceivablesTests
         Assert.Equal(before + 1, IO.Directory.GetFiles(folder, "statement*.pdf").Length)
     End Sub
 
+    ' Coupons (frmRunCoupons): both associations of the sample book have coupon settings and a
+    ' billing record, and are listed.
+    <Fact>
+    Public Sub RunCoupons_ListsBothAssociations()
+        Assert.True(mDB.Data.SetSetting("Ticket69499_LoadFullClient", "false"))
+        Caliber.Globals.gCore.LoadStubs()
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmRunCoupons()
+                        f.LoadTreeView()
+                        Dim tree = CType(Member(f, "_tvMain"), DevExpress.XtraTreeList.TreeList)
+                        Dim clients = tree.GetNodeList().Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().Where(Function(n) TypeOf n.Tag Is SharedObjects.ComboObj)
+                        Assert.Equal({1, 2}, clients.Select(Function(n) CType(n.Tag, SharedObjects.ComboObj).ID).OrderBy(Function(i) i).ToArray())
+                    End Using
+                End Sub)
+    End Sub
+
+    ' Homeowner ACH (frmMain, Generate ACH File): an association made active by its own Save is
+    ' offered with its drafting homes in the client and account picker of its bank.
+    <Fact>
+    Public Sub HomeownerACH_OffersTheActiveAssociation()
+        Caliber.Globals.gCore.LoadStubs()
+        Dim client = Caliber.Globals.gCore.Clients.GetClientFromID(1)
+        Dim er As String = ""
+        Assert.True(client.LoadFull(er), er)
+        client.IsActive = True
+        Sta.Run(Sub() Assert.True(client.Save(er), er))
+        Dim ds As New DataSet
+        Assert.True(mDB.Data.SelectFill("EXEC GetACHClientsPerBank 1", "Clients", ds, er), er)
+        Assert.True(mDB.Data.SelectFill("EXEC GetACHUnitPaymentPlansByBank 1", "PPUnits", ds, er), er)
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmClientAndUnitAccountSelect(mDB.Data, 1, ds, "R", True)
+                        Dim tree = CType(Member(f, "_tvMain"), DevExpress.XtraTreeList.TreeList)
+                        Assert.Equal({"Willow Creek HOA"}, tree.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().Select(Function(n) CStr(n.GetValue(0))).ToArray())
+                    End Using
+                End Sub)
+    End Sub
+
 End Class
