@@ -24,6 +24,25 @@ BEGIN
 END $$;
 -- A bit column takes 1/0 on INSERT and UPDATE (SET IsDeleted = 1).
 UPDATE pg_cast SET castcontext = 'a' WHERE castsource = 'integer'::regtype AND casttarget = 'boolean'::regtype;
+-- The T-SQL text a caller hands to a procedure to run inside it (a column list, a WHERE fragment) reaches no stand-in:
+-- ISNULL stands as isnull; tsql_text turns, outside its quoted strings, x.[Name] into x.Name, [Heading] and an unquoted
+-- heading after AS into "Heading" (T-SQL keeps a heading's case), dbo.F into F, and ISNULL(x, 0) <> '' into
+-- ISNULL(x, 0) <> 0 (T-SQL reads that '' as 0); tsql_open runs it as the named cursor that the stand-in reads as rows.
+CREATE OR REPLACE FUNCTION isnull(anycompatible, anycompatible) RETURNS anycompatible LANGUAGE sql IMMUTABLE AS 'SELECT COALESCE($1, $2)';
+CREATE OR REPLACE FUNCTION isnull(boolean, integer) RETURNS boolean LANGUAGE sql IMMUTABLE AS 'SELECT COALESCE($1, $2 <> 0)';
+CREATE OR REPLACE FUNCTION tsql_text(s text) RETURNS text LANGUAGE sql IMMUTABLE AS $$
+  SELECT coalesce(string_agg(CASE WHEN m[1] LIKE '''%' THEN m[1] ELSE
+    regexp_replace(regexp_replace(regexp_replace(regexp_replace(m[1], '\.\[(\w+)\]', '.\1', 'g'), '\[([^]]*)\]', '"\1"', 'g'),
+      '\mdbo\.', '', 'gi'), '\mAS\s+([A-Za-z_]\w*)\M', 'AS "\1"', 'gi') END, '' ORDER BY n), '')
+  FROM regexp_matches(regexp_replace(coalesce(s, ''), '(isnull\([^()]*,\s*0\)\s*<>\s*)''''', '\10', 'gi'), '(''(?:[^'']|'''')*''|[^'']+)', 'g')
+    WITH ORDINALITY AS t(m, n)
+$$;
+CREATE OR REPLACE FUNCTION tsql_open(name text, query text) RETURNS refcursor LANGUAGE plpgsql AS $$
+BEGIN
+  IF EXISTS (SELECT 1 FROM pg_cursors c WHERE c.name = tsql_open.name) THEN EXECUTE format('CLOSE %I', name); END IF;
+  EXECUTE format('DECLARE %I CURSOR WITH HOLD FOR %s', name, query);
+  RETURN name;
+END $$;
 
 -- Settings: name/value pairs (GetSettingValue, LoadSettingValue, SetSettingValue, GetCaliberVersion).
 CREATE TABLE IF NOT EXISTS Settings (

@@ -1412,3 +1412,25 @@ BEGIN
   UPDATE Contacts SET LoginID1 = id, LastModified = LOCALTIMESTAMP WHERE Contacts.ContactID = $1;
   RETURN QUERY SELECT id;
 END $$;
+
+-- frmDXClientContacts (Print): "LoadClientContactReportData" (@ClientID, @ColumnString (T-SQL on cc contact, l its group membership,
+-- g the group, v the vendor it stands for, m the management company, tp its phones, te its e-mails; g.GroupName first),
+-- @WhereClause (T-SQL filter)) -> the association's contacts by group, in the caller's columns.
+CREATE OR REPLACE FUNCTION LoadClientContactReportData(p_ClientID integer, p_ColumnString text, p_WhereClause text)
+RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+BEGIN
+  RETURN NEXT tsql_open('loadclientcontactreportdata', format('SELECT %s FROM ClientContacts cc
+      LEFT JOIN LinkContactToContactGroup l ON l.ContactID = cc.ClientContactID AND NOT l.IsDeleted
+      LEFT JOIN ContactGroups g ON g.GroupID = l.ContactGroupID AND NOT g.IsDeleted
+      LEFT JOIN Vendors v ON cc.RefType = 14 AND v.VendorID = cc.RefID
+      LEFT JOIN LATERAL (SELECT x.* FROM MgmtCoSettings x ORDER BY x.MgmtCoID LIMIT 1) m ON true
+      LEFT JOIN LATERAL (SELECT max(CASE WHEN t.PhoneType = ''Work'' THEN coalesce(ph.AreaCode || ''-'', '''') || ph.Number END) AS WorkPhone,
+          max(CASE WHEN t.PhoneType = ''Home'' THEN coalesce(ph.AreaCode || ''-'', '''') || ph.Number END) AS HomePhone,
+          max(CASE WHEN t.PhoneType = ''Mobile'' THEN coalesce(ph.AreaCode || ''-'', '''') || ph.Number END) AS CellPhone
+        FROM Phones ph LEFT JOIN PhoneTypes t ON t.PhoneTypeID = ph.PhoneTypeID WHERE ph.RefType = 25 AND ph.RefID = cc.ClientContactID AND NOT ph.IsDeleted) tp ON true
+      LEFT JOIN LATERAL (SELECT (array_agg(e.Email ORDER BY e.IsPrimary DESC NULLS LAST, e.EmailID))[1] AS Email1,
+          (array_agg(e.Email ORDER BY e.IsPrimary DESC NULLS LAST, e.EmailID))[2] AS Email2
+        FROM Emails e WHERE e.RefType = 25 AND e.RefID = cc.ClientContactID AND NOT e.IsDeleted) te ON true
+    WHERE cc.ClientID = %s AND NOT cc.IsDeleted%s ORDER BY g.GroupName NULLS FIRST, cc.Name, cc.ClientContactID',
+    tsql_text(coalesce(nullif(p_ColumnString, ''), 'g.GroupName')), coalesce(p_ClientID, 0), tsql_text(p_WhereClause)));
+END $$;

@@ -4025,3 +4025,81 @@ RETURNS TABLE (ContactID integer, UnitAccountID integer, Recipient varchar, Firs
 LANGUAGE sql STABLE AS $$
   SELECT r.* FROM unnest($1) AS id CROSS JOIN LATERAL rprt_letter_recipients(id) r
 $$;
+
+-- frmReports (Insurance Report): "LoadInsuranceReport" (@AllInsurance, @Days, @InsuredType 0 vendors / 1 associations / 2 both,
+-- @InsuredTypeID the one vendor or association (0: all), @ShowNoInsurance, @IncludeExempt, @IncludeInactive, @Columns (T-SQL on
+-- v vendor, c association, i policy, it its type), @IncludeAllExpired, @UserID) -> the insured and their policies (all, or
+-- those expired or expiring within @Days; an expired one only when no later policy of its type stands, unless
+-- @IncludeAllExpired), or with @ShowNoInsurance the insured that hold no current policy; by insured name.
+CREATE OR REPLACE FUNCTION LoadInsuranceReport(p_AllInsurance boolean, p_Days integer, p_InsuredType integer, p_InsuredTypeID integer,
+  p_ShowNoInsurance boolean, p_IncludeExempt boolean, p_IncludeInactive boolean, p_Columns text, p_IncludeAllExpired boolean, p_UserID integer)
+RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+BEGIN
+  RETURN NEXT tsql_open('loadinsurancereport', format('SELECT %s FROM (
+      SELECT 14 AS RefType, x.VendorID AS RefID FROM Vendors x WHERE %3$s IN (0, 2) AND NOT x.IsDeleted AND (%4$s = 0 OR x.VendorID = %4$s)
+        AND (%6$L OR NOT x.InsuranceExempt) AND (%7$L OR coalesce(x.IsActive, true))
+      UNION ALL SELECT 1, x.ClientID FROM Clients x WHERE %3$s IN (1, 2) AND NOT x.IsDeleted AND (%4$s = 0 OR x.ClientID = %4$s)
+        AND (%7$L OR NOT x.InActive)) r
+    LEFT JOIN Vendors v ON r.RefType = 14 AND v.VendorID = r.RefID LEFT JOIN Clients c ON r.RefType = 1 AND c.ClientID = r.RefID
+    LEFT JOIN Insurance i ON NOT %5$L AND i.RefType = r.RefType AND i.RefID = r.RefID AND NOT i.IsDeleted
+    LEFT JOIN InsuranceTypes it ON it.InsuranceTypeID = i.InsuranceTypeID
+    WHERE CASE WHEN %5$L THEN NOT EXISTS (SELECT 1 FROM Insurance y WHERE y.RefType = r.RefType AND y.RefID = r.RefID AND NOT y.IsDeleted
+                                                                    AND coalesce(y.ExpirationDate, ''infinity'') >= LOCALTIMESTAMP::date)
+               ELSE i.InsuranceID IS NOT NULL AND (%2$L OR i.ExpirationDate <= LOCALTIMESTAMP::date + %8$s)
+                 AND (%9$L OR coalesce(i.ExpirationDate, ''infinity'') >= LOCALTIMESTAMP::date OR NOT EXISTS (SELECT 1 FROM Insurance y
+                      WHERE y.RefType = i.RefType AND y.RefID = i.RefID AND y.InsuranceTypeID = i.InsuranceTypeID AND NOT y.IsDeleted
+                        AND y.ExpirationDate > i.ExpirationDate)) END
+    ORDER BY coalesce(v.CompanyName, c.ClientName), i.ExpirationDate', tsql_text(coalesce(nullif(p_Columns, ''), 'coalesce(v.CompanyName, c.ClientName) AS [Insured Name]')),
+    coalesce(p_AllInsurance, true), coalesce(p_InsuredType, 2), coalesce(p_InsuredTypeID, 0), coalesce(p_ShowNoInsurance, false),
+    coalesce(p_IncludeExempt, false), coalesce(p_IncludeInactive, false), coalesce(p_Days, 30), coalesce(p_IncludeAllExpired, false)));
+END $$;
+
+-- frmSelectNotesReportOptions (Notes Report): "LoadClientNotesForReport" (@ClientID, @Client, @ClientContact, @Unit, @UnitAccount
+-- (which notes), @SecType 0 all / 1 public and board / 2 public / 3 internal, @Columns (T-SQL on n note, u home, e author,
+-- c category; 'XXX' AS [Type] and 'XXX' AS Item name the kind and what it is on), @SinceDate) -> the association's notes of
+-- those kinds since the date, each after a leading NoteID, by kind, item and date.
+CREATE OR REPLACE FUNCTION LoadClientNotesForReport(p_ClientID integer, p_Client boolean, p_ClientContact boolean, p_Unit boolean,
+  p_UnitAccount boolean, p_SecType integer, p_Columns text, p_SinceDate varchar)
+RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+DECLARE cols text := replace(replace(tsql_text(coalesce(nullif(p_Columns, ''), 'n.Note')), '''XXX'' AS "Type"', 'r.Kind AS "Type"'), '''XXX'' AS "Item"', 'r.Item AS "Item"');
+BEGIN
+  RETURN NEXT tsql_open('loadclientnotesforreport', format('SELECT n.NoteID, %s FROM (
+      SELECT 1 AS RefType, x.ClientID AS RefID, ''Association''::text AS Kind, x.ClientName::text AS Item, NULL::integer AS UnitID FROM Clients x
+        WHERE %3$L AND x.ClientID = %2$s
+      UNION ALL SELECT 25, x.ClientContactID, ''Association Contact'', x.Name, NULL FROM ClientContacts x WHERE %4$L AND x.ClientID = %2$s AND NOT x.IsDeleted
+      UNION ALL SELECT 3, x.UnitID, ''Home'', x.Address1, x.UnitID FROM Units x JOIN Groups g ON g.GroupID = x.GroupID
+        WHERE %5$L AND g.ClientID = %2$s AND NOT x.IsDeleted
+      UNION ALL SELECT 13, x.UnitAccountID, ''Homeowner Account'', x.AccountNumber, x.UnitID FROM UnitAccounts x JOIN Units y ON y.UnitID = x.UnitID
+        JOIN Groups g ON g.GroupID = y.GroupID WHERE %6$L AND g.ClientID = %2$s AND NOT x.IsDeleted) r
+    JOIN Notes n ON n.RefType = r.RefType AND n.RefID = r.RefID AND NOT n.IsDeleted AND n.NoteDate >= %8$L::timestamp
+    LEFT JOIN Units u ON u.UnitID = r.UnitID LEFT JOIN Employees e ON e.EmployeeID = n.AuthorID LEFT JOIN NoteCategories c ON c.CategoryID = n.CategoryID
+    WHERE %7$s = 0 OR (%7$s = 1 AND NOT coalesce(n.InternalViewOnly, false)) OR (%7$s = 2 AND NOT coalesce(n.InternalViewOnly, false)
+      AND NOT coalesce(n.BoardMembersOK, false)) OR (%7$s = 3 AND coalesce(n.InternalViewOnly, false))
+    ORDER BY r.Kind, r.Item, n.NoteDate, n.NoteID', cols, coalesce(p_ClientID, 0), coalesce(p_Client, false), coalesce(p_ClientContact, false),
+    coalesce(p_Unit, false), coalesce(p_UnitAccount, false), coalesce(p_SecType, 0), coalesce(nullif(p_SinceDate, ''), '1/1/2000')));
+END $$;
+
+-- frmReports (Vendor Report): "LoadVendorReportData" (@ReportType 0 all / 1 those of an association / 2 those of an activity type,
+-- @ClientID, @ActivityTypeID, @GroupBy (c.ClientName or ActivityType), @Columns (T-SQL on v vendor, vc its primary contact),
+-- @ShowInsurance, @ShowActiveOnly) -> a leading VendorID, the grouping, the caller's columns and Insurance (the vendor's
+-- policies), by grouping and name.
+CREATE OR REPLACE FUNCTION LoadVendorReportData(p_ReportType integer, p_ClientID integer, p_ActivityTypeID integer, p_GroupBy varchar,
+  p_Columns text, p_ShowInsurance boolean, p_ShowActiveOnly boolean)
+RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+DECLARE grp text := CASE p_GroupBy WHEN 'c.ClientName' THEN 'c.ClientName' WHEN 'ActivityType' THEN 'a.ActivityType' END;
+BEGIN
+  RETURN NEXT tsql_open('loadvendorreportdata', format('SELECT v.VendorID, %7$s%8$s, (SELECT string_agg(coalesce(t.InsuranceType || '': '', '''')
+        || coalesce(i.InsuranceCompany, '''') || coalesce('' #'' || i.PolicyNumber, '''') || coalesce('' exp. '' || to_char(i.ExpirationDate, ''MM/DD/YYYY''), ''''),
+        ''; '' ORDER BY i.ExpirationDate) FROM Insurance i LEFT JOIN InsuranceTypes t ON t.InsuranceTypeID = i.InsuranceTypeID
+        WHERE i.RefType = 14 AND i.RefID = v.VendorID AND NOT i.IsDeleted) AS "Insurance"
+    FROM Vendors v
+      LEFT JOIN LATERAL (SELECT x.* FROM VendorContacts x WHERE x.VendorID = v.VendorID AND NOT x.IsDeleted ORDER BY x.IsPrimary DESC, x.VContactID LIMIT 1) vc ON true
+      LEFT JOIN (VendorAssignments va JOIN Clients c ON c.ClientID = va.RefID AND NOT c.IsDeleted) ON va.VendorID = v.VendorID AND va.RefType = 1
+        AND NOT va.DoNotAllow AND (%2$s = 1 OR %1$L = ''c.ClientName'') AND (%2$s <> 1 OR va.RefID = %3$s)
+      LEFT JOIN (LinkVendorToActivityType la JOIN VendorActivityTypes a ON a.ActivityTypeID = la.ActivityTypeID AND NOT a.IsDeleted)
+        ON la.VendorID = v.VendorID AND (%2$s = 2 OR %1$L = ''a.ActivityType'') AND (%2$s <> 2 OR la.ActivityTypeID = %4$s)
+    WHERE NOT v.IsDeleted AND (NOT %5$L OR coalesce(v.IsActive, true))
+      AND (%2$s <> 1 OR va.VendorID IS NOT NULL) AND (%2$s <> 2 OR la.VendorID IS NOT NULL)
+    ORDER BY %6$s v.CompanyName, v.VendorID', coalesce(grp, ''), coalesce(p_ReportType, 0), coalesce(p_ClientID, 0), coalesce(p_ActivityTypeID, 0),
+    coalesce(p_ShowActiveOnly, false), coalesce(grp || ',', ''), coalesce(grp || ' AS "' || substr(grp, 3) || '", ', ''), tsql_text(coalesce(nullif(p_Columns, ''), 'v.CompanyName'))));
+END $$;

@@ -2433,3 +2433,38 @@ LANGUAGE sql STABLE AS $$
   WHERE c.LinkUnitAccountID = $1 AND NOT c.IsDeleted AND (c.IsOwner OR c.IsPrimary)
   ORDER BY c.IsPrimary DESC, c.ContactID
 $$;
+
+-- frmRecurringWorkOrders (Memorized Maintenance Items): "EXEC LoadAllRecurringWOs '<T-SQL filter on alias p>'" -> the recurring
+-- work orders that pass the caller's filter (its clients, categories, last use, schedule), each with the association, the
+-- place, the knowledge-base category and item, the vendor and its recurring category.
+CREATE OR REPLACE FUNCTION LoadAllRecurringWOs(p_Filter text) RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+BEGIN
+  RETURN NEXT tsql_open('loadallrecurringwos', 'SELECT p.*, c.ClientName, coalesce(u.Address1, ca.Name, g.GroupName) AS Location,
+      k.CategoryName AS KBCatName, i.ItemName AS KBItemName, coalesce(v.CompanyName, v.VendorName) AS Vendor, rc.Category,
+      trim(coalesce(e.FirstName, '''') || '' '' || coalesce(e.LastName, '''')) AS Inspector
+    FROM MaintenanceProblems p LEFT JOIN Clients c ON c.ClientID = p.ClientID LEFT JOIN Groups g ON g.GroupID = p.GroupID
+      LEFT JOIN Units u ON p.RefType = 3 AND u.UnitID = p.RefID LEFT JOIN CommonAreas ca ON p.RefType = 4 AND ca.CommonAreaID = p.RefID
+      LEFT JOIN KBCategories k ON k.KBCatID = p.KBCatID LEFT JOIN KBItems i ON i.KBItemID = p.KBItemID LEFT JOIN Vendors v ON v.VendorID = p.VendorID
+      LEFT JOIN RecurringWOCategories rc ON rc.CategoryID = p.RecInvCategoryID LEFT JOIN Employees e ON e.EmployeeID = p.InspectorID
+    WHERE coalesce(p.Recurring, false) AND NOT p.IsDeleted' || tsql_text(p_Filter) || ' ORDER BY c.ClientName, p.ProblemDate DESC, p.ProblemID');
+END $$;
+
+-- frmWorkLogOptions (Work Log): "LoadMaintCoWorkLogReport" (@ClientIDs: T-SQL filter on clients c and employees vc, @GroupBy:
+-- the grouping expression, @Columns: the T-SQL column list) -> the maintenance company's work orders (p) with their
+-- association, group, category, item, assigned employee (vc) and vendor, in the caller's columns, by its grouping.
+CREATE OR REPLACE FUNCTION LoadMaintCoWorkLogReport(p_ClientIDs text, p_GroupBy text, p_Columns text) RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+BEGIN
+  RETURN NEXT tsql_open('loadmaintcoworklogreport', 'SELECT ' || tsql_text(coalesce(nullif(p_Columns, ''), 'p.WorkOrderNumber')) || '
+    FROM MaintenanceProblems p JOIN Clients c ON c.ClientID = p.ClientID LEFT JOIN Groups g ON g.GroupID = p.GroupID
+      LEFT JOIN KBCategories kbc ON kbc.KBCatID = p.KBCatID LEFT JOIN KBItems kbi ON kbi.KBItemID = p.KBItemID
+      LEFT JOIN (SELECT e.EmployeeID AS VContactID, trim(coalesce(e.FirstName, '''') || '' '' || coalesce(e.LastName, '''')) AS Name FROM Employees e) vc
+        ON vc.VContactID = p.AssignedTo
+      LEFT JOIN Vendors v ON v.VendorID = p.VendorID
+    WHERE NOT p.IsDeleted' || tsql_text(p_ClientIDs) || ' ORDER BY ' || coalesce(tsql_text(nullif(p_GroupBy, '')) || ', ', '') || 'p.ProblemDate, p.ProblemID');
+END $$;
+
+-- frmWorkLogOptions (Notes column): dbo.GetProblemNotes(<ProblemID>) -> the work order's notes, oldest first, one a line.
+CREATE OR REPLACE FUNCTION GetProblemNotes(p_ProblemID integer) RETURNS text LANGUAGE sql STABLE AS $$
+  SELECT string_agg(to_char(n.NoteDate, 'MM/DD/YYYY') || ': ' || n.Note, E'\n' ORDER BY n.NoteDate, n.NoteID)
+  FROM Notes n WHERE n.RefType = 6 AND n.RefID = $1 AND NOT n.IsDeleted
+$$;
