@@ -645,3 +645,21 @@ SELECT InvoiceID, '2026-02-01', 'February grounds maintenance', 1, 300, 300, 8, 
 -- ClientCloner's copy of a client makes it (the contacts query joins ClientDetails cd; the homeowner field codes'
 -- sources above name its cn the contact, u its home, ua its account).
 INSERT INTO ClientDetails (ClientID) SELECT c.ClientID FROM Clients c WHERE NOT EXISTS (SELECT 1 FROM ClientDetails d WHERE d.ClientID = c.ClientID);
+
+-- Work queues and their reports (issue 31, dashboards and work queues): maintenance statuses, a recurring work order
+-- category, two work orders of Willow Creek HOA (memorized, recurring) assigned to the maintenance company's
+-- employees, notes on the association, a home and a work order, and policies of a vendor and an association.
+INSERT INTO ProblemStatuses (Status, BaseType) VALUES ('Open', 0), ('Waiting on Vendor', 0), ('Completed', 1);
+INSERT INTO RecurringWOCategories (Category) VALUES ('Seasonal'), ('Monthly');
+INSERT INTO MaintenanceProblems (WorkOrderNumber, ClientID, GroupID, RefType, RefID, KBCatID, KBItemID, InspectorID, ProblemDate, Print, Description,
+                                 Source, Status, VendorID, DeadlineDate, AssignedTo, Recurring, RecInvCategoryID, SchFrequency, ProblemStatusID)
+VALUES ('WO-1001', 1, 1, 3, 1, 1, 1, 1, '2026-01-12', false, 'Front lawn needs mowing', 0, 0, 1, '2026-01-26', 1, true, 1, 0, 1),
+       ('WO-1002', 1, 1, 3, 2, 2, 3, 2, '2026-02-03', false, 'Leak at the water meter', 0, 0, 2, '2026-02-10', 2, true, 2, 0, 2);
+INSERT INTO NoteCategories (NoteType, CategoryName) VALUES (0, 'General');
+INSERT INTO Notes (RefType, RefID, Type, Note, NoteDate, InternalViewOnly, BoardMembersOK, CategoryID, AuthorID)
+VALUES (1, 1, 0, 'Annual meeting set for March', '2026-01-20', false, false, 1, 1),
+       (3, 1, 0, 'Owner asked about the fence rules', '2026-01-22', false, false, 1, 2),
+       (6, 1, 0, 'Vendor confirmed the mowing schedule', '2026-01-13', true, false, 1, 1);
+INSERT INTO Insurance (Name, RefType, RefID, InsuranceCompany, PolicyNumber, BeginDate, ExpirationDate, Amount, Deductible, InsuranceTypeID)
+VALUES ('General liability', 14, 1, 'Cascade Mutual', 'GL-55012', '2025-07-01', '2027-06-30', 1000000, 1000, 1),
+       ('Master policy', 1, 1, 'Northwest Casualty', 'MP-2210', '2025-03-01', '2026-02-28', 5000000, 5000, 1);

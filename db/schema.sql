@@ -27,11 +27,11 @@ UPDATE pg_cast SET castcontext = 'a' WHERE castsource = 'integer'::regtype AND c
 -- The T-SQL text a caller hands to a procedure to run inside it (a column list, a WHERE fragment) reaches no stand-in:
 -- ISNULL stands as isnull; tsql_text turns, outside its quoted strings, x.[Name] into x.Name, [Heading] and an unquoted
 -- heading after AS into "Heading" (T-SQL keeps a heading's case), dbo.F into F, and ISNULL(x, 0) <> '' into
--- ISNULL(x, 0) <> 0 (T-SQL reads that '' as 0); tsql_open runs it as the named cursor that the stand-in reads as rows.
+-- ISNULL(x, 0) <> 0 (T-SQL reads that '' as 0), after a space (the stand-in trims the text it is handed); tsql_open runs it as the named cursor that the stand-in reads as rows.
 CREATE OR REPLACE FUNCTION isnull(anycompatible, anycompatible) RETURNS anycompatible LANGUAGE sql IMMUTABLE AS 'SELECT COALESCE($1, $2)';
 CREATE OR REPLACE FUNCTION isnull(boolean, integer) RETURNS boolean LANGUAGE sql IMMUTABLE AS 'SELECT COALESCE($1, $2 <> 0)';
 CREATE OR REPLACE FUNCTION tsql_text(s text) RETURNS text LANGUAGE sql IMMUTABLE AS $$
-  SELECT coalesce(string_agg(CASE WHEN m[1] LIKE '''%' THEN m[1] ELSE
+  SELECT coalesce(' ' || string_agg(CASE WHEN m[1] LIKE '''%' THEN m[1] ELSE
     regexp_replace(regexp_replace(regexp_replace(regexp_replace(m[1], '\.\[(\w+)\]', '.\1', 'g'), '\[([^]]*)\]', '"\1"', 'g'),
       '\mdbo\.', '', 'gi'), '\mAS\s+([A-Za-z_]\w*)\M', 'AS "\1"', 'gi') END, '' ORDER BY n), '')
   FROM regexp_matches(regexp_replace(coalesce(s, ''), '(isnull\([^()]*,\s*0\)\s*<>\s*)''''', '\10', 'gi'), '(''(?:[^'']|'''')*''|[^'']+)', 'g')

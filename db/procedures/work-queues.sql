@@ -2460,7 +2460,7 @@ BEGIN
       LEFT JOIN (SELECT e.EmployeeID AS VContactID, trim(coalesce(e.FirstName, '''') || '' '' || coalesce(e.LastName, '''')) AS Name FROM Employees e) vc
         ON vc.VContactID = p.AssignedTo
       LEFT JOIN Vendors v ON v.VendorID = p.VendorID
-    WHERE NOT p.IsDeleted' || tsql_text(p_ClientIDs) || ' ORDER BY ' || coalesce(tsql_text(nullif(p_GroupBy, '')) || ', ', '') || 'p.ProblemDate, p.ProblemID');
+    WHERE NOT p.IsDeleted' || tsql_text(p_ClientIDs) || ' ORDER BY ' || CASE WHEN p_GroupBy <> '' THEN tsql_text(p_GroupBy) || ', ' ELSE '' END || 'p.ProblemDate, p.ProblemID');
 END $$;
 
 -- frmWorkLogOptions (Notes column): dbo.GetProblemNotes(<ProblemID>) -> the work order's notes, oldest first, one a line.
