@@ -1432,5 +1432,5 @@ BEGIN
           (array_agg(e.Email ORDER BY e.IsPrimary DESC NULLS LAST, e.EmailID))[2] AS Email2
         FROM Emails e WHERE e.RefType = 25 AND e.RefID = cc.ClientContactID AND NOT e.IsDeleted) te ON true
     WHERE cc.ClientID = %s AND NOT cc.IsDeleted%s ORDER BY g.GroupName NULLS FIRST, cc.Name, cc.ClientContactID',
-    tsql_text(coalesce(nullif(p_ColumnString, ''), 'g.GroupName')), coalesce(p_ClientID, 0), tsql_text(p_WhereClause)));
+    tsql_text(coalesce(nullif(p_ColumnString, ''), 'g.GroupName'), true), coalesce(p_ClientID, 0), tsql_text(p_WhereClause)));
 END $$;

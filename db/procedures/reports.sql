@@ -4049,7 +4049,7 @@ BEGIN
                  AND (%9$L OR coalesce(i.ExpirationDate, ''infinity'') >= LOCALTIMESTAMP::date OR NOT EXISTS (SELECT 1 FROM Insurance y
                       WHERE y.RefType = i.RefType AND y.RefID = i.RefID AND y.InsuranceTypeID = i.InsuranceTypeID AND NOT y.IsDeleted
                         AND y.ExpirationDate > i.ExpirationDate)) END
-    ORDER BY coalesce(v.CompanyName, c.ClientName), i.ExpirationDate', tsql_text(coalesce(nullif(p_Columns, ''), 'coalesce(v.CompanyName, c.ClientName) AS [Insured Name]')),
+    ORDER BY coalesce(v.CompanyName, c.ClientName), i.ExpirationDate', tsql_text(coalesce(nullif(p_Columns, ''), 'coalesce(v.CompanyName, c.ClientName) AS [Insured Name]'), true),
     coalesce(p_AllInsurance, true), coalesce(p_InsuredType, 2), coalesce(p_InsuredTypeID, 0), coalesce(p_ShowNoInsurance, false),
     coalesce(p_IncludeExempt, false), coalesce(p_IncludeInactive, false), coalesce(p_Days, 30), coalesce(p_IncludeAllExpired, false)));
 END $$;
@@ -4061,7 +4061,7 @@ END $$;
 CREATE OR REPLACE FUNCTION LoadClientNotesForReport(p_ClientID integer, p_Client boolean, p_ClientContact boolean, p_Unit boolean,
   p_UnitAccount boolean, p_SecType integer, p_Columns text, p_SinceDate varchar)
 RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
-DECLARE cols text := replace(replace(tsql_text(coalesce(nullif(p_Columns, ''), 'n.Note')), '''XXX'' AS "Type"', 'r.Kind AS "Type"'), '''XXX'' AS "Item"', 'r.Item AS "Item"');
+DECLARE cols text := replace(replace(tsql_text(coalesce(nullif(p_Columns, ''), 'n.Note'), true), '''XXX'' AS "Type"', 'r.Kind AS "Type"'), '''XXX'' AS "Item"', 'r.Item AS "Item"');
 BEGIN
   RETURN NEXT tsql_open('loadclientnotesforreport', format('SELECT n.NoteID, %s FROM (
       SELECT 1 AS RefType, x.ClientID AS RefID, ''Association''::text AS Kind, x.ClientName::text AS Item, NULL::integer AS UnitID FROM Clients x
@@ -4101,5 +4101,5 @@ BEGIN
     WHERE NOT v.IsDeleted AND (NOT %5$L OR coalesce(v.IsActive, true))
       AND (%2$s <> 1 OR va.VendorID IS NOT NULL) AND (%2$s <> 2 OR la.VendorID IS NOT NULL)
     ORDER BY %6$s v.CompanyName, v.VendorID', coalesce(grp, ''), coalesce(p_ReportType, 0), coalesce(p_ClientID, 0), coalesce(p_ActivityTypeID, 0),
-    coalesce(p_ShowActiveOnly, false), coalesce(grp || ',', ''), coalesce(grp || ' AS "' || substr(grp, 3) || '", ', ''), tsql_text(coalesce(nullif(p_Columns, ''), 'v.CompanyName'))));
+    coalesce(p_ShowActiveOnly, false), coalesce(grp || ',', ''), coalesce(grp || ' AS "' || substr(grp, 3) || '", ', ''), tsql_text(coalesce(nullif(p_Columns, ''), 'v.CompanyName'), true)));
 END $$;

@@ -2454,7 +2454,7 @@ END $$;
 -- association, group, category, item, assigned employee (vc) and vendor, in the caller's columns, by its grouping.
 CREATE OR REPLACE FUNCTION LoadMaintCoWorkLogReport(p_ClientIDs text, p_GroupBy text, p_Columns text) RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
 BEGIN
-  RETURN NEXT tsql_open('loadmaintcoworklogreport', 'SELECT ' || tsql_text(coalesce(nullif(p_Columns, ''), 'p.WorkOrderNumber')) || '
+  RETURN NEXT tsql_open('loadmaintcoworklogreport', 'SELECT ' || tsql_text(coalesce(nullif(p_Columns, ''), 'p.WorkOrderNumber'), true) || '
     FROM MaintenanceProblems p JOIN Clients c ON c.ClientID = p.ClientID LEFT JOIN Groups g ON g.GroupID = p.GroupID
       LEFT JOIN KBCategories kbc ON kbc.KBCatID = p.KBCatID LEFT JOIN KBItems kbi ON kbi.KBItemID = p.KBItemID
       LEFT JOIN (SELECT e.EmployeeID AS VContactID, trim(coalesce(e.FirstName, '''') || '' '' || coalesce(e.LastName, '''')) AS Name FROM Employees e) vc

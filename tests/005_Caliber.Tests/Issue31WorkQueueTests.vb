@@ -14,6 +14,21 @@ Public Class Issue31WorkQueueTests
         SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
     End Sub
 
+    Private Shared Function SettingsPath() As String
+        Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(dir)
+        Return dir & IO.Path.DirectorySeparatorChar
+    End Function
+
+    ' The report the program's report viewer shows last.
+    Private Shared Function ShownReport() As String
+        Dim srv = ReportGenUtility.Functions.SRV
+        Dim html = CType(srv.GetType().GetField("mRB", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(srv), CommonClasses.ReportBase).mHTML
+        srv.Close()
+        ReportGenUtility.Functions.KillSRV()
+        Return html
+    End Function
+
     Private Shared Function Member(f As Object, name As String) As Object
         Return f.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(f)
     End Function
@@ -35,18 +50,37 @@ Public Class Issue31WorkQueueTests
     ' work orders with their items, vendors and notes in every checked column.
     <Fact>
     Public Sub WorkLog_ListsTheWorkOrdersInTheCheckedColumns()
-        Caliber.Globals.gUserSettingsPath = IO.Path.GetTempPath()
+        Caliber.Globals.gUserSettingsPath = SettingsPath()
         Sta.Run(Sub()
                     Using f As New frmWorkLogOptions()
                         f.Show()
                         Dim groupBy As Object = Member(f, "cboGroupBy")
                         groupBy.SelectedItem = "Client"
                         f.GetType().GetMethod("btnNext_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {Nothing, EventArgs.Empty})
-                        Dim srv = ReportGenUtility.Functions.SRV
-                        Dim html = CType(srv.GetType().GetField("mRB", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(srv), CommonClasses.ReportBase).mHTML
-                        srv.Close()
+                        Dim html = ShownReport()
                         Assert.Matches("Willow Creek HOA[\s\S]*WO-1001[\s\S]*Lawn not mowed[\s\S]*Greenway Landscaping[\s\S]*Vendor confirmed the mowing schedule", html)
                         Assert.Matches("WO-1002[\s\S]*Leaking pipe[\s\S]*Bright Spark Electric", html)
+                    End Using
+                End Sub)
+    End Sub
+
+    ' Notes Report (frmSelectNotesReportOptions, Next): with the homes' notes checked it lists the
+    ' association's own notes and its homes' notes, each under its kind and item, and no work order's note.
+    <Fact>
+    Public Sub NotesReport_ListsTheAssociationsAndItsHomesNotes()
+        Caliber.Globals.gUserSettingsPath = SettingsPath()
+        Caliber.Globals.gCore = New DataCore.Core(Caliber.Globals.DT)
+        Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(New Common_Objects.Client(Caliber.Globals.DT.ConnectionString, Caliber.Globals.DT.URL, Caliber.Globals.DT.ConnectionType, 1) With {.ClientID = 1, .Name = "Willow Creek HOA"})
+        Sta.Run(Sub()
+                    Using f As New frmSelectNotesReportOptions(1)
+                        f.Show()
+                        Dim homes As Object = Member(f, "chkUnit")
+                        homes.Checked = True
+                        f.GetType().GetMethod("btnNext_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {Nothing, EventArgs.Empty})
+                        Dim html = ShownReport()
+                        Assert.Matches("Association[\s\S]*Willow Creek HOA[\s\S]*Annual meeting set for March[\s\S]*Maria Lopez", html)
+                        Assert.Matches("Home[\s\S]*12 Willow Ln[\s\S]*Owner asked about the fence rules[\s\S]*Daniel Kim", html)
+                        Assert.DoesNotContain("Vendor confirmed the mowing schedule", html)
                     End Using
                 End Sub)
     End Sub
