@@ -209,11 +209,8 @@ Partial Public Class frmDXArchitecturalViewer
 
                 dTable.AcceptChanges()
 
-                ' Newest ProcessStartDate comes first. Field(Of DateTime) throws on DBNull, so
-                ' every remaining row needs a start date.
-                Dim dv As DataView = dTable.AsEnumerable() _
-                    .OrderByDescending(Function(c) c.Field(Of DateTime)("ProcessStartDate")) _
-                    .AsDataView
+                ' Newest ProcessStartDate comes first.
+                Dim dv As DataView = New DataView(dTable, "", "ProcessStartDate DESC", DataViewRowState.CurrentRows)
 
                 gcMain.DataSource = dv
 

@@ -237,9 +237,8 @@ Partial Public Class frmDXMaintenanceViewer
                         End If
                     End If
                     Dim dv As DataView
-                    ' Newest first. Every row needs a non-null ProblemDate, because Field(Of Date)
-                    ' cannot read a null into a Date.
-                    dv = dTable.AsEnumerable().OrderByDescending(Function(dr) dr.Field(Of Date)("ProblemDate")).AsDataView()
+                    ' Newest first.
+                    dv = New DataView(dTable, "", "ProblemDate DESC", DataViewRowState.CurrentRows)
                     gcMain.DataSource = dv
 
                     Dim sHAlign() As String = New String() {"LotNumber", "UnitNumber", "ClientName", "StatusText", "ProblemDate", "MaintenanceType",

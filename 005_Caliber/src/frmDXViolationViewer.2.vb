@@ -210,10 +210,10 @@ Partial Public Class frmDXViolationViewer
                         End If
                     End If
 
-                    ' AsDataView gives a view over the rows of dTable, so checkbox edits made
+                    ' The view is over the rows of dTable, so checkbox edits made
                     ' through the grid land in those rows. Rows are shown newest ViolationDate
                     ' first.
-                    Dim dv As DataView = (From c As DataRow In dTable Order By c.Field(Of Date)("ViolationDate") Descending).AsDataView
+                    Dim dv As DataView = New DataView(dTable, "", "ViolationDate DESC", DataViewRowState.CurrentRows)
                     gcMain.DataSource = dv
 
                     Dim sBodyFields() As String = {"UnitAccountNumber", "HearingDate", "NextFineAmount", "ViolationNumber", "TemplateName", "StatusText", "ClientName", "DisplayName", _

@@ -2149,7 +2149,7 @@ CREATE VIEW ProblemViewerRow AS
 -- <awaiting printing>, <open>, <past due>, <monitored>, <service requests>, <closed> (1/0), <all dates>, <from>, <to>, <InspectorID>,
 -- <KBCatID>, <KBItemID>, <VendorID>, <invoiced: 0 any, 1 yes, 2 no>, <AssignedTo>, <dates are the closing date>, <UserID>,
 -- <show inactive associations>" -> the work orders of the scope (0: any) in the chosen statuses and dates; the inspector
--- filters only when it is not the viewing user (the viewer sends the user for "any inspector").
+-- filters only when it is not the viewing user (the viewer sends the user, or -1, for "any inspector"; a VendorID of -1 is any vendor).
 CREATE OR REPLACE FUNCTION LoadProblems(p_Level integer, p_RefID integer, p_GroupID integer, p_ClientID integer, p_DivisionID integer, p_All integer,
   p_AwaitingPrinting integer, p_Open integer, p_PastDue integer, p_Monitored integer, p_ServiceRequests integer, p_Closed integer, p_AllDates integer,
   p_DateStart timestamp, p_DateEnd timestamp, p_InspectorID integer, p_KBCatID integer, p_KBItemID integer, p_VendorID integer, p_Invoiced integer,
@@ -2167,8 +2167,8 @@ LANGUAGE sql STABLE AS $$
          OR (coalesce($10, 0) <> 0 AND r.Status = 2) OR (coalesce($11, 0) <> 0 AND r.Status = 3) OR (coalesce($12, 0) <> 0 AND r.Status = 1))
     AND (coalesce($13, 1) <> 0 OR CASE WHEN coalesce($22, 0) <> 0 THEN r.ClosedDate ELSE r.ProblemDate END
                                   BETWEEN coalesce($14, '-infinity') AND coalesce($15, 'infinity'))
-    AND (coalesce($16, 0) = 0 OR $16 = $23 OR r.InspectorID = $16)
-    AND (coalesce($17, 0) = 0 OR r.KBCatID = $17) AND (coalesce($18, 0) = 0 OR r.KBItemID = $18) AND (coalesce($19, 0) = 0 OR r.VendorID = $19)
+    AND (coalesce($16, 0) <= 0 OR $16 = $23 OR r.InspectorID = $16)
+    AND (coalesce($17, 0) = 0 OR r.KBCatID = $17) AND (coalesce($18, 0) = 0 OR r.KBItemID = $18) AND (coalesce($19, 0) <= 0 OR r.VendorID = $19)
     AND (coalesce($20, 0) = 0 OR ($20 = 1 AND coalesce(r.Invoiced, false)) OR ($20 = 2 AND NOT coalesce(r.Invoiced, false)))
     AND (coalesce($21, 0) = 0 OR r.AssignedTo = $21)
   ORDER BY r.ProblemDate DESC
