@@ -23,7 +23,7 @@ Partial Public Class frmTaskViewer
     Private bAllDayClick As Boolean = False
     Private WithEvents pnlLeft As PlannerPanel = Nothing
     Private mRowsCount As Integer = 97
-    Private mSavePath As String = UnifiedUserSettingsPath.gUnifiedUserSettingsPath & "Tasks\"
+    Private mSavePath As String = UnifiedUserSettingsPath.gUnifiedUserSettingsPath & "Tasks" & IO.Path.DirectorySeparatorChar
     Private bShowAdminView As Boolean = False
     Private mViewUserID As Integer = 0
     Private mStartTimer As Boolean = True

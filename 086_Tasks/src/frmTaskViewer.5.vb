@@ -98,7 +98,7 @@ Partial Public Class frmTaskViewer
 			If Not mTimePosList Is Nothing Then
 				For Each t In mTimePosList
 					If t.PosTime = ts Then
-						pnlScheduled.VerticalScroll.Value = t.Point.Y - 50
+						pnlScheduled.AutoScrollPosition = New Point(0, t.Point.Y - 50)
 						Exit For
 					End If
 				Next

@@ -57,4 +57,42 @@ Public Class Issue34JobTests
                     End Using
                 End Sub)
     End Sub
+
+    ' Daily tasks (frmTaskViewer): the planner draws and lists the user's two tasks of the day, and a
+    ' status that completes, chosen from its task menu, completes the selected one alone.
+    <Fact>
+    Public Sub TaskPlanner_ShowsTwoTasksAndCompletesOne()
+        Dim er As String = ""
+        Dim home As String = IO.Path.Combine(IO.Path.GetTempPath(), "issue34-" & Guid.NewGuid().ToString("N"))
+        Dim oldHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        IO.Directory.CreateDirectory(home)
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", home)
+        Try
+            Assert.True(New CaliberData.ConnectionSettings With {.ConnectionString = mDB.Data.ConnectionString,
+                                                                 .ConnectionType = AlmeVo.Enums.ConnectionTypes.DirectOnly}.Save(er), er)
+            Dim done As New Tasks.TaskStatus(0, "Done") With {.IsCompleting = True}
+            Assert.True(done.Save(er), er)
+            For Each name In {"Call the roofer", "Order pool chlorine"}
+                Dim t As New Tasks.Task() With {.TaskName = name, .StartDate = Today, .AllDay = True, .ActiveDays = "1111111",
+                                               .UntilCompleted = True, .TaskType = New Tasks.TaskType()}
+                Assert.True(t.Save(er), er)
+            Next
+            Sta.Run(Sub()
+                        Using f As New Tasks.frmTaskViewer(1, True, "Caliber", False)
+                            Dim args = New Object() {""}
+                            Assert.True(CBool(Invoke(f, "LoadForm", args)), CStr(args(0)))
+                            Dim list = Field(Of List(Of Tasks.Task))(f, "mTaskList")
+                            Assert.Equal({"Call the roofer", "Order pool chlorine"}, list.Select(Function(x) x.TaskName).ToArray())
+                            list(0).IsSelected = True
+                            Dim menu = Field(Of ToolStripMenuItem)(f, "cmTaskListStatus")
+                            menu.DropDownItems.Cast(Of ToolStripItem).Single(Function(i) i.Text = "Done").PerformClick()
+                            list = Field(Of List(Of Tasks.Task))(f, "mTaskList")
+                            Assert.Equal({True, False}, list.Select(Function(x) x.Status IsNot Nothing AndAlso x.Status.IsCompleting).ToArray())
+                        End Using
+                    End Sub)
+        Finally
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", oldHome)
+            IO.Directory.Delete(home, True)
+        End Try
+    End Sub
 End Class

@@ -77,7 +77,7 @@ namespace StaticObjects.Classes
 
                         if (mDisable)
                         {
-                            return sPath + "\\Caliber\\";
+                            return Path.Combine(sPath, "Caliber") + Path.DirectorySeparatorChar;
                         }                        
 
                         if (sPath != null)
@@ -172,7 +172,7 @@ namespace StaticObjects.Classes
                             }
 
 
-                            return sPath + "\\Caliber\\";
+                            return Path.Combine(sPath, "Caliber") + Path.DirectorySeparatorChar;
                         }
                      
                 }
