@@ -95,4 +95,31 @@ Public Class Issue34JobTests
             IO.Directory.Delete(home, True)
         End Try
     End Sub
+
+    ' Master AP workflow: a new process named and given a second stage in its editor (Add Stage) is
+    ' saved by the master form with both stages, and read back by its load.
+    <Fact>
+    Public Sub APWorkflow_AProcessSavedWithTwoStagesIsReadBack()
+        Dim name As String = "Two-step " & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Sta.Run(Sub()
+                    Using m As New APForms.Forms.frmAPWorkFlowMaster(mDB.Data.ConnectionString, mDB.Data.URL, CInt(mDB.Data.ConnectionType), 1, "manager", "Welcome1", "Maria Lopez"),
+                          ed As New APForms.Forms.frmAPEditWFProcess(New APEmptyClasses.Functions.CreateEmptyClass().GetEmptyProcess(), 1)
+                        m.Show()
+                        ed.Show()
+                        Dim uc = Field(Of APForms.UserControls.ucAPEditWFProcess)(ed, "ucEditor")
+                        Field(Of Control)(uc, "txtProcessName").Text = name
+                        Invoke(uc, "btnAddStage_Click", Nothing, EventArgs.Empty)
+                        uc.APWFProcess.Stages(1).StageName = "Board approval" ' typed into the new stage's cell
+                        Field(Of Button)(ed, "btnOK").PerformClick()
+                        Assert.Equal(DialogResult.OK, ed.DialogResult)
+                        Invoke(m, "SaveEditProcess", ed.Process)
+                        Assert.True(ed.Process.ProcessID > 0)
+                        Dim back = New APEmptyClasses.Functions.CreateEmptyClass().GetEmptyProcess()
+                        back.ProcessID = ed.Process.ProcessID
+                        back.Stages.Clear()
+                        Invoke(m, "LoadStagesForProcess", back, New APEmptyClasses.Functions.CreateEmptyClass().GetEmptyErrorHelper())
+                        Assert.Equal({"New Stage", "Board approval"}, back.Stages.Select(Function(st) st.StageName).ToArray())
+                    End Using
+                End Sub)
+    End Sub
 End Class

@@ -28,6 +28,7 @@ namespace APForms.Forms
             Controls.Add(ucEditor);
             Controls.Add(pnlButtons);
             CancelButton = btnCancel;
+            ucEditor.SomethingChanged += () => Text = "Edit Workflow Process *";
             ucEditor.loadForm(oProcess, iUserID);
             btnOK.Click += (s, e) =>
             {

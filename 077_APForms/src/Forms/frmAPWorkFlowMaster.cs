@@ -224,10 +224,9 @@ namespace APForms.Forms
                 DevExpress.XtraEditors.XtraMessageBox.Show(sMsg, "Error", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error);
                 return;
             }
-            // Only a process that already has an ID gets its stages saved. SaveAPProcess may set
-            // ProcessID on proc itself, since iID is never read; if it stays 0, stages and
-            // parameters are skipped, but client links and options below still save with ProcessID
-            // 0.
+            // The saved process's ID is copied onto it, so its stages and parameters are saved under it.
+            if (iID > 0)
+                proc.ProcessID = iID;
             if (proc.ProcessID > 0)
             {
                 //Process was saved, save out the stages
@@ -298,9 +297,10 @@ namespace APForms.Forms
             }
             // LoadForm replaces _Processes with fresh objects that have no stages, options or
             // clients loaded. Re-running the selection handler on the list's current selection
-            // loads them again for the info panel.
+            // loads them again for the info panel (none is selected while the book has no master process).
             Abstracts.AP.APWorkFlowProcessAbs selected = ucProcesses.SelectedProcess;
-            SelectedProcessChanged(selected);
+            if (selected != null)
+                SelectedProcessChanged(selected);
         }
 
         /// <summary>
