@@ -2014,7 +2014,7 @@ CREATE VIEW ViolationViewerRow AS
 -- <past due>, <monitored>, <closed>, <bypassed> (flags 1/0), <custom dates>, <from>, <to>, <InspectorID>, <KBCatID>, <KBItemID>,
 -- <date from: 0 created, 1 last status, 2 last action>, <UserID>, <show inactive associations>" -> the violations of the scope
 -- (0: any) in the chosen statuses (awaiting printing: a letter waits), dates, category and item; the inspector filters
--- only when it is not the viewing user (the viewer sends the user for "any inspector").
+-- only when it is not the viewing user (the viewer sends the user, or -1, for "any inspector").
 CREATE OR REPLACE FUNCTION LoadViolations(p_UnitID integer, p_GroupID integer, p_ClientID integer, p_DivisionID integer, p_All integer,
   p_AwaitingPrinting integer, p_Open integer, p_PastDue integer, p_Monitored integer, p_Closed integer, p_Bypassed integer, p_CustomDates integer,
   p_DateStart timestamp, p_DateEnd timestamp, p_InspectorID integer, p_KBCatID integer, p_KBItemID integer, p_DateFromOption integer, p_UserID integer,
@@ -2032,7 +2032,7 @@ LANGUAGE sql STABLE AS $$
     AND (coalesce($12, 0) = 0 OR CASE coalesce($18, 0) WHEN 2 THEN coalesce(r.LastVActionDate, r.ViolationDate)
                                                       WHEN 1 THEN coalesce(r.ClosedDate, r.LastVActionDate, r.ViolationDate)
                                                       ELSE r.ViolationDate END BETWEEN coalesce($13, '-infinity') AND coalesce($14, 'infinity'))
-    AND (coalesce($15, 0) = 0 OR $15 = $19 OR r.InspectorID = $15)
+    AND (coalesce($15, 0) <= 0 OR $15 = $19 OR r.InspectorID = $15)
     AND (coalesce($16, 0) = 0 OR r.KBCatID = $16) AND (coalesce($17, 0) = 0 OR r.KBItemID = $17)
   ORDER BY r.ViolationDate DESC
 $$;
