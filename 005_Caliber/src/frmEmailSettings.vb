@@ -17,7 +17,7 @@ Public Class frmEmailSettings
     Dim curSetting As EmailFactory.Email.Setting
 
     ' Clear Local Email Settings
-    Private mLocalEmailSettingsFilePath As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + "\Caliber\emailsettings.bin"
+    Private mLocalEmailSettingsFilePath As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "Caliber", "emailsettings.bin")
 
     Public Sub New(ByVal GlobalSetting As Boolean)
         MyBase.New()

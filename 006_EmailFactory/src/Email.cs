@@ -255,10 +255,10 @@ namespace EmailFactory
             mGlobalSetting = GlobalSetting;
         }
         /// <summary>
-        /// A per-user path under the roaming application data folder; Save fails if the folder does
-        /// not exist.
+        /// A per-user path in the program's folder under the roaming application data folder; Save
+        /// makes the folder when it is missing.
         /// </summary>
-        string SettingsFilePath = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + @"\Brightwell\emailsettings.bin";
+        string SettingsFilePath = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "Caliber", "emailsettings.bin");
         public void Load(string globalSMTP)
         {
             // A missing file leaves every field at its current value and only applies the SMTP
@@ -363,6 +363,7 @@ namespace EmailFactory
             FileStream fs = default(FileStream);
             BinaryFormatter bf = new BinaryFormatter();
             // If Serialize throws, the file is left truncated and the stream is not closed.
+            Directory.CreateDirectory(Path.GetDirectoryName(SettingsFilePath));
             fs = new FileStream(SettingsFilePath, FileMode.Create);
             bf.Serialize(fs, this);
             fs.Close();
