@@ -645,3 +645,9 @@ SELECT InvoiceID, '2026-02-01', 'February grounds maintenance', 1, 300, 300, 8, 
 -- ClientCloner's copy of a client makes it (the contacts query joins ClientDetails cd; the homeowner field codes'
 -- sources above name its cn the contact, u its home, ua its account).
 INSERT INTO ClientDetails (ClientID) SELECT c.ClientID FROM Clients c WHERE NOT EXISTS (SELECT 1 FROM ClientDetails d WHERE d.ClientID = c.ClientID);
+
+-- Task agent login (frmTaskAgentLogin, Tools > Task Agent Configuration): the task agent partner the program names by its
+-- id (TASK_AGENT_PARTNER_ID 3), on this machine, its credentials not yet entered.
+INSERT INTO IntegrationPartners (IntegrationPartnerID, CompanyName, BaseUrl, Visibility, AllowEditCredentials)
+VALUES (3, 'Task Agent', 'http://localhost/taskagent', 'Internal', true) ON CONFLICT (IntegrationPartnerID) DO NOTHING;
+DO $$ BEGIN PERFORM setval(pg_get_serial_sequence('IntegrationPartners', 'integrationpartnerid'), (SELECT max(IntegrationPartnerID) FROM IntegrationPartners)); END $$;

@@ -59,6 +59,8 @@ Public Class frmTaskAgentLogin
 
         Dim username As String = txtUsername.EditValue
         Dim password As String = txtPassword.EditValue
+        integrationPartner.ClientId = username
+        integrationPartner.ClientSecret = password
 
         ' On any save error the message is shown and the dialog stays open with no result set.
         Try

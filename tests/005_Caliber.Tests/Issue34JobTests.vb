@@ -122,4 +122,21 @@ Public Class Issue34JobTests
                     End Using
                 End Sub)
     End Sub
+
+    ' Task agent login (Tools, Task Agent Configuration): the user name and password typed are saved as the task
+    ' agent partner's credentials, which keeps its name and address.
+    <Fact>
+    Public Sub TaskAgentLogin_SavesTheTypedCredentials()
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmTaskAgentLogin(3), closer As New Timer With {.Interval = 200, .Enabled = True}
+                        AddHandler closer.Tick, Sub() Array.ForEach(Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Modal).ToArray(), Sub(d) d.Close())
+                        f.Show()
+                        Field(Of Control)(f, "txtUsername").Text = "agent.maria"
+                        Field(Of Control)(f, "txtPassword").Text = "Rooftop-7"
+                        Invoke(f, "btnSave_Click", Nothing, EventArgs.Empty)
+                    End Using
+                End Sub)
+        Dim p = Common_Objects.CommonFunctions.GetIntegrationPartner(3, mDB.Data, Nothing)
+        Assert.Equal("Task Agent|http://localhost/taskagent|agent.maria|Rooftop-7", p.CompanyName & "|" & p.BaseUrl & "|" & p.ClientId & "|" & p.ClientSecret)
+    End Sub
 End Class
