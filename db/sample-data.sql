@@ -728,3 +728,8 @@ VALUES (1, 1, 0, 'Annual meeting set for March', '2026-01-20', false, false, 1, 
 INSERT INTO Insurance (Name, RefType, RefID, InsuranceCompany, PolicyNumber, BeginDate, ExpirationDate, Amount, Deductible, InsuranceTypeID)
 VALUES ('General liability', 14, 1, 'Cascade Mutual', 'GL-55012', '2025-07-01', '2027-06-30', 1000000, 1000, 1),
        ('Master policy', 1, 1, 'Northwest Casualty', 'MP-2210', '2025-03-01', '2026-02-28', 5000000, 5000, 1);
+-- Task agent login (frmTaskAgentLogin, Tools > Task Agent Configuration): the task agent partner the program names by its
+-- id (TASK_AGENT_PARTNER_ID 3), on this machine, its credentials not yet entered.
+INSERT INTO IntegrationPartners (IntegrationPartnerID, CompanyName, BaseUrl, Visibility, AllowEditCredentials)
+VALUES (3, 'Task Agent', 'http://localhost/taskagent', 'Internal', true) ON CONFLICT (IntegrationPartnerID) DO NOTHING;
+DO $$ BEGIN PERFORM setval(pg_get_serial_sequence('IntegrationPartners', 'integrationpartnerid'), (SELECT max(IntegrationPartnerID) FROM IntegrationPartners)); END $$;
