@@ -645,3 +645,7 @@ SELECT InvoiceID, '2026-02-01', 'February grounds maintenance', 1, 300, 300, 8, 
 -- ClientCloner's copy of a client makes it (the contacts query joins ClientDetails cd; the homeowner field codes'
 -- sources above name its cn the contact, u its home, ua its account).
 INSERT INTO ClientDetails (ClientID) SELECT c.ClientID FROM Clients c WHERE NOT EXISTS (SELECT 1 FROM ClientDetails d WHERE d.ClientID = c.ClientID);
+
+-- Remit Funds to Rental Owners (frmRemitFundsForRentalOwners, by division): Harbor View Rentals stands at the top of the
+-- tree (ParentID 0), so it is in no division, as the remit form's clients with no division are told (DivisionID 0).
+UPDATE Clients SET DivisionID = 0 WHERE ClientID = 2 AND ParentID = 0;

@@ -180,9 +180,8 @@ Public Class frmEmailSettings
 
         For Each existingSetting As EmailFactory.Email.Setting In curEmail.Settings
             If Not existingSetting Is Nothing Then
-                ' Matching is by enum name against the combo text, so the list must hold the names
-                ' exactly as the enum gives them.
-                If existingSetting.Type.ToString = cboTypes.SelectedItem Then
+                ' Matching is by the value the combo text names, as a type has more than one name.
+                If existingSetting.Type = [Enum].Parse(GetType(EmailFactory.Email.Setting.EmailSettingTypes), cboTypes.SelectedItem) Then
                     txtBody.Text = existingSetting.Body
                     txtCC.Text = existingSetting.CCAddresses
                     txtDisplay.Text = existingSetting.FromDisplayName
@@ -213,9 +212,7 @@ Public Class frmEmailSettings
             chkReturnReceipt.Checked = newsetting.ReturnReceipt
             chkUseUserEmail.Checked = newsetting.UseUsersEmailAddress
             chkManagerEmail.Checked = newsetting.UseManagerEmailAddress
-            ' The combo index is stored as the setting type, so this holds only while the list
-            ' shows every type name in enum order.
-            newsetting.Type = cboTypes.SelectedIndex
+            newsetting.Type = [Enum].Parse(GetType(EmailFactory.Email.Setting.EmailSettingTypes), cboTypes.SelectedItem)
             curEmail.Settings.Add(newsetting)
             curSetting = newsetting
         End If

@@ -117,7 +117,7 @@ namespace ThemeTools
 			ArchitectureTheme = Architectural,
 
 			// Names the 005 (Caliber) filter, picture, time and status forms (g4's) pass; the shared default end colour.
-			Edit,
+			Edit = Medium + 1,
 			History,
 			Management,
 			Rectangular,

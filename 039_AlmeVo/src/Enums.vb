@@ -1077,7 +1077,7 @@ Public Class Enums
         CaliberFHA ' a module the document control (037) names: its clients keep no web documents
         ecCalRental = Rental ' the name the budgeting form (046) gives the rental module
         ' The module of the clients the billing files (029) leave out of the pending-charge filter.
-        MODULE_CELLS
+        MODULE_CELLS = 24
         ' Names the invoice entry part (024) uses: those that name a member above are joined to it.
         Corporate = CorporateAcct
         ' The report group form (089) keeps the violation (deed restriction) options to associations.
@@ -1093,18 +1093,18 @@ Public Class Enums
         ClientMgmt = CompanyManagement
         MultiUnitHome = 12
         Residential = 13
-    ' Names the 005 (Caliber) files use.
-    ARModule = 14
-    PropertyManagement = 15
+        ' Names the 005 (Caliber) files use.
+        ARModule = 14
+        PropertyManagement = Rental
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         AP = 16
         CVLEngine = 17
-        CalPM = 18
+        CalPM = Rental
         CorporateAccounting = CorporateAcct
-        Funds = 19
+        Funds = HOA
         HomeOwners = HOA
         RentalManagement = Rental
-        iArchitect = 20
+        iArchitect = HOA
         iManagementCo = CompanyManagement
         iRentals = Rental
         mmCorporateDiv = Corporate
@@ -1302,6 +1302,8 @@ Public Class Enums
         Unknown = 7
         ' The AP check printing wrapper's (041 OldWrapper) type before a constructor sets one.
         Dummy = None
+        ' Names the scheduler settings forms (084) use.
+        Server = WebServiceOnly
     End Enum
 
     ''' <summary>
@@ -1924,11 +1926,11 @@ Public Class Enums
         AR = 0
         GL = 1
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
-        Adjustment = 2
+        Adjustment = GL
         DepositTypeAR = AR
         DepositTypeGL = GL
-        Deposit_t = 3
-        Receipt = 4
+        Deposit_t = AR
+        Receipt = AR
         GeneralLedger_t = GL
     End Enum
 
@@ -2067,6 +2069,9 @@ Public Class Enums
         None = 0
         Implicit = 1
         Explicit = 2
+        ' Names the scheduler settings forms (084) use.
+        ExplicitTLS = Explicit
+        ImplicitTLS = Implicit
     End Enum
 
     ''' <summary>
@@ -2628,8 +2633,8 @@ Public Class Enums
         ArchitecturalArbitration = 22
         ArchitecturalRequest = Architectural
         MaintenanceProblem = Maintenance
-        UnitAccountRental = 25
-        UnitGeneral = 26
+        UnitAccountRental = UnitAccount
+        UnitGeneral = Unit
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
         Note = GeneralNote
         ART = 27
@@ -3189,7 +3194,7 @@ Public Class Enums
         <Custom(PAYMENT_TYPE_AP_VALUE, "512")> Veltalix = -9
         <Description("Avid")>
         <Custom(PAYMENT_TYPE_AP_VALUE, "1024")> Avid = -10
-        FrontEndEDI = -11
+        FrontEndEDI = 35
         ' Names the AP classes (035, 073) use that no member above stands for.
         ManualExistingSeries = -2
         Undefined = -12
@@ -3783,7 +3788,7 @@ Public Class Enums
         ' 061's other name for the type a positive (user-defined) report ID runs as.
         Quick_Call = AccountsChargesDue_WithSpecificNoteSequence
         ' Names the report files (089) use that no member above stands for.
-        ACH
+        ACH = 1000 ' apart from the numbered kinds below, which end at 549
         ACHCustomers
         ACHPaymentPlan
         ACHPendingPaymentReport
@@ -4216,6 +4221,36 @@ Public Class Enums
         Daily = DailyAt
         WeeklyDayX = WeeklyAt
         MonthsDayX = MonthlyAt
+        ' Names the scheduler settings forms (084) use.
+        Monthly = MonthlyAt
+        Weekly = WeeklyAt
+        DailyAtTime = DailyAt
+        EveryXDay = Day
+        EveryXHour = Hour
+        EveryXMinute = Minute
+        EveryXMonth = Month
+        MonthlyAtDay = MonthlyAt
+        EveryXWeek = Week
+        WeeklyAtDay = WeeklyAt
+        DailyAtSpecificTime = DailyAt
+        DaysAfterLastRun = Day
+        HoursAfterLastRun = Hour
+        MinutesAfterLastRun = Minute
+        MonthsAfterLastRun = Month
+        MonthlyAtSpecificTimeAndDay = MonthlyAt
+        WeeksAfterLastRun = Week
+        WeeklyAtSpecificTimeAndDay = WeeklyAt
+        Daily_at_specified_time = DailyAt
+        Every_X_days = Day
+        Every_X_hours = Hour
+        Every_X_minutes = Minute
+        Every_X_months = Month
+        Every_X_month_at_specified_time = MonthlyAt
+        Every_X_weeks = Week
+        Every_X_week_at_specified_time = WeeklyAt
+        EveryXMin = Minute
+        MonthlyAtSpecifiedTime = MonthlyAt
+        WeeklyAtSpecificTime = WeeklyAt
     End Enum
 
     Public Enum ScheduleItemOutputTypes
@@ -4227,6 +4262,13 @@ Public Class Enums
         UploadViaAPI = 5
     ' Names the 005 (Caliber) files use.
     FTPS = FTPoverSSL
+        ' Names the scheduler settings forms (084) use.
+        FTPFileLocation = FTPoverSSL
+        ServerFileLocation = LocalFile
+        SFTPFileLocation = SFTP
+        SFTPSSH = SFTP
+        File = LocalFile
+        FTPServer = SFTP
     End Enum
 
     ''' <summary>
@@ -4409,6 +4451,50 @@ Public Class Enums
         BankLink_ELMENIA = 164
         BankLink_ELMENIA_signon_password = 165
         BankLink_ELMENIA_signon_user = 166
+        ' Names the scheduler settings forms (084) use.
+        BankToProcess = ACHBankID
+        IncludeAllCharges = ACHAllCharges
+        AlternatePaymentDescription = ACHAlternateDescription
+        ClientToProcess = ACHClientID
+        DaysBackForCharges = ACHDaysBackToIncludeCharges
+        EffectiveDateDaysFromFileDate = ACHEffectiveDateDayCount
+        IncludeManuals = ACHIncludeManualAmounts
+        IncludeOnHold = ACHIncludeOnHoldUnitAccounts
+        OneTime = ACHOneTime
+        OutputLocation = ACHOutputLocation
+        OutputLocationUserName = ACHUserName
+        OutputLocationPassword = ACHPassword
+        EmailAddress = ACHEmailNotification
+        UseFTPLocation = ACHUseFTP
+        Client = APPClientID
+        Email = APPEmailNotification
+        BankTypeID = BankStatementBankType
+        Server_Hostname = BankStatementSFTPHostName
+        Server_User_Name = BankStatementSFTPUsername
+        Server_User_Password = BankStatementSFTPPassword
+        Server_Port = BankStatementSFTPPort
+        Server_Upload_Directory_Path = BankStatementDirectory
+        Email_Notification = BankStatementEmailNotification
+        Server_Type = BankStatementFileOutputType
+        SFTP_Encryption_Type = FTPEncryptionType
+        LockboxClient = CouponQueueClientID
+        FTPHostName = CouponQueueSFTPHostName
+        FTPLogin = CouponQueueSFTPUserName
+        FTPPassword = CouponQueueSFTPPassword
+        FTPPort = CouponQueueSFTPPort
+        ExportLetterFileValue = CouponQueueFileOutputType
+        FTPEncryption = FTPEncryptionType
+        LockboxFilenameConvention = CouponQueueFileNameConvention
+        FTPRemoteDirectory = CouponQueueSFTPDirectory
+        LockboxDataFormatType = CouponQueueFileDirectory
+        BankID = PositivePayBankID
+        ServerFolderPath = PositivePaySFTPHostName
+        ServerUserName = PositivePaySFTPUserName
+        ServerPassword = PositivePaySFTPPassword
+        ServerPortNumber = PositivePaySFTPPort
+        FileOutputType = PositivePayOutputType
+        NamingConvention = PositivePayFileNameConvention
+        PositivePayValidationFileDirectory = PositivePaySFTPDirectory
     End Enum
 
     ''' <summary>
@@ -4576,21 +4662,27 @@ Public Class Enums
         DataVaultAccountRequestUpdate
         RequestChargebacks
     ' Names the 005 (Caliber) files use.
-    ACHItemsEmail = 19
-    APPtoDDA = 20
-    AutoRec = 21
-    AutomatedCDAP = 22
-    BankStatementImport = 23
+    ACHItemsEmail = AutoApplicationOfPayments
+    APPtoDDA = GenerateACHFiles
+    AutoRec = AutoReconciliationFile
+    AutomatedCDAP = AutomatedBankingIntegration
+    BankStatementImport = RetrieveBankStatements
     CaliberAuto = 24
     CaliberAutoExce = 25
-    CouponQueue_Email = 26
+    CouponQueue_Email = GenerateCouponQueueFiles
     FileProcessingPAYPurgeE = 27
     FileProcessingPurgeE = 28
     FileProcessingSysPurgeE = 29
-    LockboxEmail = 30
-    PositivePayDownload = 31
+    LockboxEmail = GenerateValidationFiles
+    PositivePayDownload = GeneratePositivePayOutput
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         AccountReconciliation = 32
+        ' Names the scheduler settings forms (084) use.
+        ACH_Batch = GenerateACHFiles
+        AppOfPayments = AutoApplicationOfPayments
+        DownloadStatement = RetrieveBankStatements
+        LockboxCouponQueue = GenerateCouponQueueFiles
+        EUCMP_Output = GeneratePositivePayOutput
     End Enum
 
     Public Enum TaxFormOutputTypes

@@ -60,22 +60,22 @@ Public Class frmACHSchedulerSettings
                     End If
                 Next
                 Select Case mSchedItem.IntervalType
-                    Case AlmeVo.Enums.ScheduleIntervals.DailyAt
+                    Case AlmeVo.Enums.ScheduleIntervals.daily
                         'daily at specified time,: interval = none
                         SetTimePickerTime(mSchedItem.ScheduledTime)
-                    Case AlmeVo.Enums.ScheduleIntervals.Day
+                    Case AlmeVo.Enums.ScheduleIntervals.Days
                         'interval in days
                         Me.nudInterval.Value = mSchedItem.Interval
-                    Case AlmeVo.Enums.ScheduleIntervals.Hour
+                    Case AlmeVo.Enums.ScheduleIntervals.Hours
                         'interval in hours
                         Me.nudInterval.Value = mSchedItem.Interval
-                    Case AlmeVo.Enums.ScheduleIntervals.Minute
+                    Case AlmeVo.Enums.ScheduleIntervals.Minutes
                         'interval in minutes
                         Me.nudInterval.Value = mSchedItem.Interval
-                    Case AlmeVo.Enums.ScheduleIntervals.Month
+                    Case AlmeVo.Enums.ScheduleIntervals.Months
                         'interval in months
                         Me.nudInterval.Value = mSchedItem.Interval
-                    Case AlmeVo.Enums.ScheduleIntervals.MonthlyAt
+                    Case AlmeVo.Enums.ScheduleIntervals.Monthly
                         'process on specified day of month
                         For Each i As String In Me.cmbDayOfMonth.Items
                             ' For Monthly, Interval holds the day of month and is matched against
@@ -86,9 +86,9 @@ Public Class frmACHSchedulerSettings
                             End If
                         Next
                         SetTimePickerTime(mSchedItem.ScheduledTime)
-                    Case AlmeVo.Enums.ScheduleIntervals.Week
+                    Case AlmeVo.Enums.ScheduleIntervals.Weeks
                         Me.nudInterval.Value = mSchedItem.Interval
-                    Case AlmeVo.Enums.ScheduleIntervals.WeeklyAt
+                    Case AlmeVo.Enums.ScheduleIntervals.Weekly
                         'process on specified day of week
                         Me.cmbDayofWeek.SelectedIndex = mSchedItem.Interval
                         SetTimePickerTime(mSchedItem.ScheduledTime)
@@ -125,9 +125,9 @@ Public Class frmACHSchedulerSettings
                 ' even if the dialog is then cancelled.
                 mSchedItem.Parameters.Clear()
                 Dim schedItemParams As ArrayList = New ArrayList
-                For Each dr As DataRow In mDS.Tables("IP").Select("TaskTypeID = " & AlmeVo.xNullFunctions.iNull(AlmeVo.Enums.TaskTypes.GenerateACHFiles, 1, True) & " AND ParentID = " & AlmeVo.xNullFunctions.iNull(mSchedItem.ItemID, 1, True))
+                For Each dr As DataRow In mDS.Tables("IP").Select("TaskTypeID = " & AlmeVo.xNullFunctions.iNull(AlmeVo.Enums.TaskTypes.ACH_Batch, 1, True) & " AND ParentID = " & AlmeVo.xNullFunctions.iNull(mSchedItem.ItemID, 1, True))
                     Dim intParamType As Integer = CInt(AlmeVo.xNullFunctions.iNull(dr("ParamType"), 0, True))
-                    If intParamType = AlmeVo.Enums.SchedulerParamTypes.ACHBankID Then
+                    If intParamType = AlmeVo.Enums.SchedulerParamTypes.BankToProcess Then
                         Dim prm As New SchedulerItemParameter(dr)
                         ' If several BankToProcess rows exist, the last one read decides the bank.
                         intBankID = AlmeVo.xNullFunctions.iNull(prm.ParamValue, 0, True)
@@ -161,15 +161,15 @@ Public Class frmACHSchedulerSettings
                 End If
                 For Each prm As SchedulerItemParameter In mSchedItem.Parameters
                     Select Case prm.ParamType
-                        Case AlmeVo.Enums.SchedulerParamTypes.ACHAllCharges
+                        Case AlmeVo.Enums.SchedulerParamTypes.IncludeAllCharges
                             If AlmeVo.xNullFunctions.bNull(prm.ParamValue, 0, True) Then
                                 Me.rdoAllOpenCharges.Checked = True
                             Else
                                 Me.rdoOnlyPriorCharges.Checked = True
                             End If
-                        Case AlmeVo.Enums.SchedulerParamTypes.ACHAlternateDescription
+                        Case AlmeVo.Enums.SchedulerParamTypes.AlternatePaymentDescription
                             Me.txtAlternateDesc.Text = AlmeVo.xNullFunctions.sNull(prm.ParamValue, 0, True)
-                        Case AlmeVo.Enums.SchedulerParamTypes.ACHClientID
+                        Case AlmeVo.Enums.SchedulerParamTypes.ClientToProcess
                             ' This repeats checks the bank change already applied. Items exist
                             ' here only when a bank was selected.
                             For Each item As SharedObjects.ComboObj In Me.lstSelectedClients.Items
@@ -181,31 +181,31 @@ Public Class frmACHSchedulerSettings
                         ' earlier in this same loop. If the DaysBackForCharges row comes first,
                         ' the designer default (all open charges) is still checked and the value
                         ' is forced to 0.
-                        Case AlmeVo.Enums.SchedulerParamTypes.ACHDaysBackToIncludeCharges
+                        Case AlmeVo.Enums.SchedulerParamTypes.DaysBackForCharges
                             If Me.rdoOnlyPriorCharges.Checked Then
                                 Me.nudDaysBackForCharges.Value = AlmeVo.xNullFunctions.iNull(prm.ParamValue, 0, True)
                             Else
                                 Me.nudDaysBackForCharges.Value = 0
                             End If
 
-                        Case AlmeVo.Enums.SchedulerParamTypes.ACHEffectiveDateDayCount
+                        Case AlmeVo.Enums.SchedulerParamTypes.EffectiveDateDaysFromFileDate
                             Me.nudEffectiveDateDays.Value = AlmeVo.xNullFunctions.iNull(prm.ParamValue, 0, True)
-                        Case AlmeVo.Enums.SchedulerParamTypes.ACHIncludeManualAmounts : Me.chkIncludeManual.Checked = AlmeVo.xNullFunctions.bNull(prm.ParamValue, 0, True)
-                        Case AlmeVo.Enums.SchedulerParamTypes.ACHIncludeOnHoldUnitAccounts : Me.chkIncludeOnHold.Checked = AlmeVo.xNullFunctions.bNull(prm.ParamValue, 0, True)
+                        Case AlmeVo.Enums.SchedulerParamTypes.IncludeManuals : Me.chkIncludeManual.Checked = AlmeVo.xNullFunctions.bNull(prm.ParamValue, 0, True)
+                        Case AlmeVo.Enums.SchedulerParamTypes.IncludeOnHold : Me.chkIncludeOnHold.Checked = AlmeVo.xNullFunctions.bNull(prm.ParamValue, 0, True)
                         ' A stored False leaves the radio pair as it is, and the designer checks
                         ' rdoRecurring by default.
-                        Case AlmeVo.Enums.SchedulerParamTypes.ACHOneTime : Me.rdoOneTime.Checked = AlmeVo.xNullFunctions.bNull(prm.ParamValue, 0, True)
-                        Case AlmeVo.Enums.SchedulerParamTypes.ACHOutputLocation : Me.txtOutputLocation.Text = AlmeVo.xNullFunctions.sNull(prm.ParamValue, 0, True)
-                        Case AlmeVo.Enums.SchedulerParamTypes.ACHUserName : Me.txtUsername.Text = AlmeVo.xNullFunctions.sNull(prm.ParamValue, 0, True)
-                        Case AlmeVo.Enums.SchedulerParamTypes.ACHPassword : Me.txtPassword.Text = AlmeVo.xNullFunctions.sNull(prm.ParamValue, 0, True)
-                        Case AlmeVo.Enums.SchedulerParamTypes.ACHEmailNotification
+                        Case AlmeVo.Enums.SchedulerParamTypes.OneTime : Me.rdoOneTime.Checked = AlmeVo.xNullFunctions.bNull(prm.ParamValue, 0, True)
+                        Case AlmeVo.Enums.SchedulerParamTypes.OutputLocation : Me.txtOutputLocation.Text = AlmeVo.xNullFunctions.sNull(prm.ParamValue, 0, True)
+                        Case AlmeVo.Enums.SchedulerParamTypes.OutputLocationUserName : Me.txtUsername.Text = AlmeVo.xNullFunctions.sNull(prm.ParamValue, 0, True)
+                        Case AlmeVo.Enums.SchedulerParamTypes.OutputLocationPassword : Me.txtPassword.Text = AlmeVo.xNullFunctions.sNull(prm.ParamValue, 0, True)
+                        Case AlmeVo.Enums.SchedulerParamTypes.EmailAddress
                             ' A rejected email stops the load here. Later parameters are not
                             ' applied and ucEmail.SetProperties is not called.
                             If Not ucEmail.AddExternal(prm.ParamValue, prm, strMsg) Then
                                 MessageBox.Show(strMsg, AlmeVo.Globals.gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                                 Exit Sub
                             End If
-                        Case AlmeVo.Enums.SchedulerParamTypes.ACHUseFTP
+                        Case AlmeVo.Enums.SchedulerParamTypes.UseFTPLocation
                             If AlmeVo.xNullFunctions.bNull(prm.ParamValue, 0, True) Then
                                 Me.rdoUseFTP.Checked = True
                             Else
@@ -285,28 +285,28 @@ Public Class frmACHSchedulerSettings
         ' in the Sunday-first list (0 = Sunday, 6 = Saturday). For daily it is 0. LoadData reads
         ' it back the same way.
         Select Case mSchedItem.IntervalType
-            Case AlmeVo.Enums.ScheduleIntervals.DailyAt
+            Case AlmeVo.Enums.ScheduleIntervals.daily
                 'daily at specified time,: interval = none
                 intInterval = 0
-            Case AlmeVo.Enums.ScheduleIntervals.Day
+            Case AlmeVo.Enums.ScheduleIntervals.Days
                 'interval in days
                 intInterval = Convert.ToInt32(Me.nudInterval.Value)
-            Case AlmeVo.Enums.ScheduleIntervals.Hour
+            Case AlmeVo.Enums.ScheduleIntervals.Hours
                 'interval in hours
                 intInterval = Convert.ToInt32(Me.nudInterval.Value)
-            Case AlmeVo.Enums.ScheduleIntervals.Minute
+            Case AlmeVo.Enums.ScheduleIntervals.Minutes
                 'interval in minutes
                 intInterval = Convert.ToInt32(Me.nudInterval.Value)
-            Case AlmeVo.Enums.ScheduleIntervals.Month
+            Case AlmeVo.Enums.ScheduleIntervals.Months
                 'interval in months
                 intInterval = Convert.ToInt32(Me.nudInterval.Value)
-            Case AlmeVo.Enums.ScheduleIntervals.MonthlyAt
+            Case AlmeVo.Enums.ScheduleIntervals.Monthly
                 'process on specified day of month
                 intInterval = CInt(Me.cmbDayOfMonth.SelectedItem)
-            Case AlmeVo.Enums.ScheduleIntervals.Week
+            Case AlmeVo.Enums.ScheduleIntervals.Weeks
                 'number of weeks between runs
                 intInterval = Convert.ToInt32(Me.nudInterval.Value)
-            Case AlmeVo.Enums.ScheduleIntervals.WeeklyAt
+            Case AlmeVo.Enums.ScheduleIntervals.Weekly
                 'process on specified day of week
                 intInterval = Me.cmbDayofWeek.SelectedIndex
         End Select
@@ -317,7 +317,7 @@ Public Class frmACHSchedulerSettings
 
         mSchedItem.ItemName = "ACH Output"
         mSchedItem.ProcessThisTask = True
-        mSchedItem.TaskType = AlmeVo.Enums.TaskTypes.GenerateACHFiles
+        mSchedItem.TaskType = AlmeVo.Enums.TaskTypes.ACH_Batch
         Dim bBankExists As Boolean = False
         Dim bIncludeCharges As Boolean = False
         Dim bAltDesc As Boolean = False
@@ -337,54 +337,54 @@ Public Class frmACHSchedulerSettings
         For Each prm In mSchedItem.Parameters
 
             Select Case prm.ParamType
-                Case AlmeVo.Enums.SchedulerParamTypes.ACHAllCharges
+                Case AlmeVo.Enums.SchedulerParamTypes.IncludeAllCharges
                     bIncludeCharges = True
                     prm.ParamValue = AlmeVo.xNullFunctions.bNull(Me.rdoAllOpenCharges.Checked, 0, True)
                     prm.IsDeleted = False
-                Case AlmeVo.Enums.SchedulerParamTypes.ACHAlternateDescription
+                Case AlmeVo.Enums.SchedulerParamTypes.AlternatePaymentDescription
                     bAltDesc = True
                     prm.ParamValue = AlmeVo.xNullFunctions.sNull(Me.txtAlternateDesc.Text, 0, True)
                     prm.IsDeleted = False
-                Case AlmeVo.Enums.SchedulerParamTypes.ACHBankID
+                Case AlmeVo.Enums.SchedulerParamTypes.BankToProcess
                     bBankExists = True
                     prm.ParamValue = CType(Me.cmbBanks.SelectedItem, Bank).BankID
                     prm.IsDeleted = False
-                Case AlmeVo.Enums.SchedulerParamTypes.ACHClientID
+                Case AlmeVo.Enums.SchedulerParamTypes.ClientToProcess
                     ' Clients are rebuilt after this loop from the checked list.
                     prm.IsDeleted = True
-                Case AlmeVo.Enums.SchedulerParamTypes.ACHDaysBackToIncludeCharges
+                Case AlmeVo.Enums.SchedulerParamTypes.DaysBackForCharges
                     bDaysBack = True
                     prm.ParamValue = AlmeVo.xNullFunctions.iNull(Me.nudDaysBackForCharges.Value, 0, True)
                     prm.IsDeleted = False
-                Case AlmeVo.Enums.SchedulerParamTypes.ACHEffectiveDateDayCount
+                Case AlmeVo.Enums.SchedulerParamTypes.EffectiveDateDaysFromFileDate
                     bEffectiveDateDays = True
                     prm.ParamValue = AlmeVo.xNullFunctions.iNull(Me.nudEffectiveDateDays.Value, 0, True)
                     prm.IsDeleted = False
-                Case AlmeVo.Enums.SchedulerParamTypes.ACHIncludeManualAmounts
+                Case AlmeVo.Enums.SchedulerParamTypes.IncludeManuals
                     bIncludeManual = True
                     prm.ParamValue = AlmeVo.xNullFunctions.bNull(chkIncludeManual.Checked, 0, True)
                     prm.IsDeleted = False
-                Case AlmeVo.Enums.SchedulerParamTypes.ACHIncludeOnHoldUnitAccounts
+                Case AlmeVo.Enums.SchedulerParamTypes.IncludeOnHold
                     bIncludeOnHold = True
                     prm.ParamValue = AlmeVo.xNullFunctions.bNull(Me.chkIncludeOnHold.Checked, 0, True)
                     prm.IsDeleted = False
-                Case AlmeVo.Enums.SchedulerParamTypes.ACHOneTime
+                Case AlmeVo.Enums.SchedulerParamTypes.OneTime
                     bOneTime = True
                     prm.ParamValue = AlmeVo.xNullFunctions.bNull(Me.rdoOneTime.Checked, 0, True)
                     prm.IsDeleted = False
-                Case AlmeVo.Enums.SchedulerParamTypes.ACHOutputLocation
+                Case AlmeVo.Enums.SchedulerParamTypes.OutputLocation
                     bOutputLocation = True
                     prm.ParamValue = Me.txtOutputLocation.Text
                     prm.IsDeleted = False
-                Case AlmeVo.Enums.SchedulerParamTypes.ACHUserName
+                Case AlmeVo.Enums.SchedulerParamTypes.OutputLocationUserName
                     bFTPUname = True
                     prm.ParamValue = AlmeVo.xNullFunctions.sNull(Me.txtUsername.Text, 0, True)
                     prm.IsDeleted = False
-                Case AlmeVo.Enums.SchedulerParamTypes.ACHPassword
+                Case AlmeVo.Enums.SchedulerParamTypes.OutputLocationPassword
                     bFTPPass = True
                     prm.ParamValue = AlmeVo.xNullFunctions.sNull(Me.txtPassword.Text.Trim(), 0, True)
                     prm.IsDeleted = False
-                Case AlmeVo.Enums.SchedulerParamTypes.ACHUseFTP
+                Case AlmeVo.Enums.SchedulerParamTypes.UseFTPLocation
                     bFTP = True
                     prm.ParamValue = AlmeVo.xNullFunctions.bNull(Me.rdoUseFTP.Checked, 0, True)
                     prm.IsDeleted = False
@@ -393,103 +393,103 @@ Public Class frmACHSchedulerSettings
         If Not bIncludeCharges Then
             prm = New SchedulerItemParameter
             prm.IsDeleted = False
-            prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.ACHAllCharges
+            prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.IncludeAllCharges
             prm.ParamValue = AlmeVo.xNullFunctions.bNull(Me.rdoAllOpenCharges.Checked, 0, True)
-            prm.TaskTypeID = AlmeVo.Enums.TaskTypes.GenerateACHFiles
+            prm.TaskTypeID = AlmeVo.Enums.TaskTypes.ACH_Batch
             mSchedItem.Parameters.Add(prm)
         End If
         If Not bAltDesc Then
             prm = New SchedulerItemParameter
             prm.IsDeleted = False
-            prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.ACHAlternateDescription
+            prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.AlternatePaymentDescription
             prm.ParamValue = AlmeVo.xNullFunctions.sNull(Me.txtAlternateDesc.Text.Trim(), 0, True)
-            prm.TaskTypeID = AlmeVo.Enums.TaskTypes.GenerateACHFiles
+            prm.TaskTypeID = AlmeVo.Enums.TaskTypes.ACH_Batch
             mSchedItem.Parameters.Add(prm)
         End If
         If Not bDaysBack Then
             prm = New SchedulerItemParameter
             prm.IsDeleted = False
-            prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.ACHDaysBackToIncludeCharges
+            prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.DaysBackForCharges
             prm.ParamValue = AlmeVo.xNullFunctions.iNull(Me.nudDaysBackForCharges.Value, 0, True)
-            prm.TaskTypeID = AlmeVo.Enums.TaskTypes.GenerateACHFiles
+            prm.TaskTypeID = AlmeVo.Enums.TaskTypes.ACH_Batch
             mSchedItem.Parameters.Add(prm)
         End If
         If Not bEffectiveDateDays Then
             prm = New SchedulerItemParameter
             prm.IsDeleted = False
-            prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.ACHEffectiveDateDayCount
+            prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.EffectiveDateDaysFromFileDate
             prm.ParamValue = AlmeVo.xNullFunctions.iNull(Me.nudEffectiveDateDays.Value, 0, True)
-            prm.TaskTypeID = AlmeVo.Enums.TaskTypes.GenerateACHFiles
+            prm.TaskTypeID = AlmeVo.Enums.TaskTypes.ACH_Batch
             mSchedItem.Parameters.Add(prm)
         End If
         If Not bIncludeManual Then
             prm = New SchedulerItemParameter
             prm.IsDeleted = False
-            prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.ACHIncludeManualAmounts
+            prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.IncludeManuals
             prm.ParamValue = AlmeVo.xNullFunctions.bNull(chkIncludeManual.Checked, 0, True)
-            prm.TaskTypeID = AlmeVo.Enums.TaskTypes.GenerateACHFiles
+            prm.TaskTypeID = AlmeVo.Enums.TaskTypes.ACH_Batch
             mSchedItem.Parameters.Add(prm)
         End If
         If Not bIncludeOnHold Then
             prm = New SchedulerItemParameter
             prm.IsDeleted = False
-            prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.ACHIncludeOnHoldUnitAccounts
+            prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.IncludeOnHold
             prm.ParamValue = AlmeVo.xNullFunctions.bNull(Me.chkIncludeOnHold.Checked, 0, True)
-            prm.TaskTypeID = AlmeVo.Enums.TaskTypes.GenerateACHFiles
+            prm.TaskTypeID = AlmeVo.Enums.TaskTypes.ACH_Batch
             mSchedItem.Parameters.Add(prm)
         End If
         If Not bOneTime Then
             prm = New SchedulerItemParameter
             prm.IsDeleted = False
-            prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.ACHOneTime
+            prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.OneTime
             prm.ParamValue = AlmeVo.xNullFunctions.bNull(Me.rdoOneTime.Checked, 0, True)
-            prm.TaskTypeID = AlmeVo.Enums.TaskTypes.GenerateACHFiles
+            prm.TaskTypeID = AlmeVo.Enums.TaskTypes.ACH_Batch
             mSchedItem.Parameters.Add(prm)
         End If
         If Not bBankExists Then
             prm = New SchedulerItemParameter
             prm.IsDeleted = False
-            prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.ACHBankID
+            prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.BankToProcess
             prm.ParamValue = AlmeVo.xNullFunctions.iNull(CType(Me.cmbBanks.SelectedItem, Bank).BankID, 0, True)
-            prm.TaskTypeID = AlmeVo.Enums.TaskTypes.GenerateACHFiles
+            prm.TaskTypeID = AlmeVo.Enums.TaskTypes.ACH_Batch
             mSchedItem.Parameters.Add(prm)
         End If
         If Not bOutputLocation Then
             prm = New SchedulerItemParameter
             prm.IsDeleted = False
-            prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.ACHOutputLocation
+            prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.OutputLocation
             prm.ParamValue = AlmeVo.xNullFunctions.sNull(Me.txtOutputLocation.Text, 0, True)
-            prm.TaskTypeID = AlmeVo.Enums.TaskTypes.GenerateACHFiles
+            prm.TaskTypeID = AlmeVo.Enums.TaskTypes.ACH_Batch
             mSchedItem.Parameters.Add(prm)
         End If
         If Not bFTPUname Then
             prm = New SchedulerItemParameter
             prm.IsDeleted = False
-            prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.ACHUserName
+            prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.OutputLocationUserName
             prm.ParamValue = AlmeVo.xNullFunctions.sNull(Me.txtUsername.Text, 0, True)
-            prm.TaskTypeID = AlmeVo.Enums.TaskTypes.GenerateACHFiles
+            prm.TaskTypeID = AlmeVo.Enums.TaskTypes.ACH_Batch
             mSchedItem.Parameters.Add(prm)
         End If
         If Not bFTPPass Then
             prm = New SchedulerItemParameter
             prm.IsDeleted = False
-            prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.ACHPassword
+            prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.OutputLocationPassword
             prm.ParamValue = AlmeVo.xNullFunctions.sNull(Me.txtPassword.Text, 0, True)
-            prm.TaskTypeID = AlmeVo.Enums.TaskTypes.GenerateACHFiles
+            prm.TaskTypeID = AlmeVo.Enums.TaskTypes.ACH_Batch
             mSchedItem.Parameters.Add(prm)
         End If
         If Not bFTP Then
             prm = New SchedulerItemParameter
             prm.IsDeleted = False
-            prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.ACHUseFTP
+            prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.UseFTPLocation
             prm.ParamValue = AlmeVo.xNullFunctions.bNull(Me.rdoUseFTP.Checked, 0, True)
-            prm.TaskTypeID = AlmeVo.Enums.TaskTypes.GenerateACHFiles
+            prm.TaskTypeID = AlmeVo.Enums.TaskTypes.ACH_Batch
             mSchedItem.Parameters.Add(prm)
         End If
         ' Every client parameter is marked deleted first. The loop below revives the clients still
         ' checked and adds new ones, so unchecked clients remain marked deleted when Save runs.
         For Each prm In mSchedItem.Parameters
-            If prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.ACHClientID Then prm.IsDeleted = True
+            If prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.ClientToProcess Then prm.IsDeleted = True
         Next
 
         For Each it As SharedObjects.ComboObj In lstSelectedClients.CheckedItems
@@ -497,7 +497,7 @@ Public Class frmACHSchedulerSettings
             ' Only the first parameter with a matching client ID is revived; any duplicate stays
             ' marked deleted.
             For Each prm In mSchedItem.Parameters
-                If prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.ACHClientID _
+                If prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.ClientToProcess _
                  AndAlso AlmeVo.xNullFunctions.iNull(prm.ParamValue, 0, True) = it.ID Then
                     prm.IsDeleted = False
                     bExists = True
@@ -506,10 +506,10 @@ Public Class frmACHSchedulerSettings
             Next
             If Not bExists Then
                 prm = New SchedulerItemParameter
-                prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.ACHClientID
+                prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.ClientToProcess
                 prm.ParamValue = it.ID
                 prm.ParamValue2 = AlmeVo.xNullFunctions.iNull(it.Tag, 0, True)
-                prm.TaskTypeID = AlmeVo.Enums.TaskTypes.GenerateACHFiles
+                prm.TaskTypeID = AlmeVo.Enums.TaskTypes.ACH_Batch
                 mSchedItem.Parameters.Add(prm)
             End If
         Next
@@ -517,7 +517,7 @@ Public Class frmACHSchedulerSettings
         ' a loaded parameter reuses it with the current cell text; any other row becomes a new
         ' parameter.
         For Each prm In mSchedItem.Parameters
-            If prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.ACHEmailNotification Then prm.IsDeleted = True
+            If prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.EmailAddress Then prm.IsDeleted = True
         Next
         For Each r As DataGridViewRow In Me.ucEmail.EmailRows
             If r.Tag IsNot Nothing Then
@@ -525,9 +525,9 @@ Public Class frmACHSchedulerSettings
                 CType(r.Tag, SchedulerItemParameter).ParamValue = AlmeVo.xNullFunctions.sNull(Me.ucEmail.GetCellValue(r, 0), 0, True)
             Else
                 prm = New SchedulerItemParameter
-                prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.ACHEmailNotification
+                prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.EmailAddress
                 prm.ParamValue = AlmeVo.xNullFunctions.sNull(Me.ucEmail.GetCellValue(r, 0), 0, True)
-                prm.TaskTypeID = AlmeVo.Enums.TaskTypes.GenerateACHFiles
+                prm.TaskTypeID = AlmeVo.Enums.TaskTypes.ACH_Batch
                 mSchedItem.Parameters.Add(prm)
             End If
         Next
@@ -557,7 +557,7 @@ Public Class frmACHSchedulerSettings
         Me.lblInterval.Visible = False
 
         Select Case ComboItem.ID
-            Case AlmeVo.Enums.ScheduleIntervals.DailyAt
+            Case AlmeVo.Enums.ScheduleIntervals.daily
                 'daily at specified time,: interval = none
                 Me.lblTimeOfDay.Visible = True
                 Me.pnlTimePicker.Visible = True
@@ -566,31 +566,31 @@ Public Class frmACHSchedulerSettings
                 ' below its label, at cmbDayOfMonth.Left.
                 Me.lblTimeOfDay.Location = lblLoc1.Location
                 Me.pnlTimePicker.Location = New Point(Me.cmbDayOfMonth.Left, Me.lblLoc1.Bottom + 2)
-            Case AlmeVo.Enums.ScheduleIntervals.Day
+            Case AlmeVo.Enums.ScheduleIntervals.Days
                 'interval in days
                 Me.nudInterval.Visible = True
                 Me.lblInterval.Visible = True
                 Me.lblInterval.Location = lblLoc1.Location
                 Me.nudInterval.Location = New Point(Me.cmbDayOfMonth.Left, Me.lblLoc1.Bottom + 2)
-            Case AlmeVo.Enums.ScheduleIntervals.Hour
+            Case AlmeVo.Enums.ScheduleIntervals.Hours
                 'interval in hours
                 Me.nudInterval.Visible = True
                 Me.lblInterval.Visible = True
                 Me.lblInterval.Location = lblLoc1.Location
                 Me.nudInterval.Location = New Point(Me.cmbDayOfMonth.Left, Me.lblLoc1.Bottom + 2)
-            Case AlmeVo.Enums.ScheduleIntervals.Minute
+            Case AlmeVo.Enums.ScheduleIntervals.Minutes
                 'interval in minutes
                 Me.nudInterval.Visible = True
                 Me.lblInterval.Visible = True
                 Me.lblInterval.Location = lblLoc1.Location
                 Me.nudInterval.Location = New Point(Me.cmbDayOfMonth.Left, Me.lblLoc1.Bottom + 2)
-            Case AlmeVo.Enums.ScheduleIntervals.Month
+            Case AlmeVo.Enums.ScheduleIntervals.Months
                 'interval in months
                 Me.nudInterval.Visible = True
                 Me.lblInterval.Visible = True
                 Me.lblInterval.Location = lblLoc1.Location
                 Me.nudInterval.Location = New Point(Me.cmbDayOfMonth.Left, Me.lblLoc1.Bottom + 2)
-            Case AlmeVo.Enums.ScheduleIntervals.MonthlyAt
+            Case AlmeVo.Enums.ScheduleIntervals.Monthly
                 'process on specified day of month
                 Me.lblDayOfMonth.Visible = True
                 Me.cmbDayOfMonth.Visible = True
@@ -600,12 +600,12 @@ Public Class frmACHSchedulerSettings
                 Me.pnlTimePicker.Visible = True
                 Me.lblTimeOfDay.Location = lblSecondLoc.Location
                 Me.pnlTimePicker.Location = New Point(Me.cmbDayOfMonth.Left, Me.lblSecondLoc.Bottom + 2)
-            Case AlmeVo.Enums.ScheduleIntervals.Week
+            Case AlmeVo.Enums.ScheduleIntervals.Weeks
                 Me.nudInterval.Visible = True
                 Me.lblInterval.Visible = True
                 Me.lblInterval.Location = lblLoc1.Location
                 Me.nudInterval.Location = New Point(Me.cmbDayOfMonth.Left, Me.lblLoc1.Bottom + 2)
-            Case AlmeVo.Enums.ScheduleIntervals.WeeklyAt
+            Case AlmeVo.Enums.ScheduleIntervals.Weekly
 
                 'process on specified day of week
                 Me.lblDayOfWeek.Visible = True
@@ -634,7 +634,7 @@ Public Class frmACHSchedulerSettings
         For Each prm As SchedulerItemParameter In mSchedItem.Parameters
             ' Only client parameters not marked deleted count as selected.
             If prm.IsDeleted Then Continue For
-            If prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.ACHClientID Then al.Add(AlmeVo.xNullFunctions.iNull(prm.ParamValue, 0, True))
+            If prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.ClientToProcess Then al.Add(AlmeVo.xNullFunctions.iNull(prm.ParamValue, 0, True))
         Next
         Me.lstSelectedClients.Items.Clear()
         Dim ds As New DataSet

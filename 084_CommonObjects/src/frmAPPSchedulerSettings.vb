@@ -22,7 +22,7 @@ Public Class frmAPPSchedulerSettings
 
         ' For the listed server URLs, the hourly and minutely interval types are left out of the
         ' list.
-        If Globals.DT.ConnectionType = Enums.ConnectionTypes.WebServiceOnly Then
+        If Globals.DT.ConnectionType = Enums.ConnectionTypes.Server Then
             If (Globals.DT.URL.ToLower.Contains("asp.hostone.example")) Or
                 (Globals.DT.URL.ToLower.Contains("asp.hosttwo.example")) Or
                 (Globals.DT.URL.ToLower.Contains("hostthree.example")) Then
@@ -78,17 +78,17 @@ Public Class frmAPPSchedulerSettings
             ' If the stored type has no item in the list, nothing is selected, and only the value
             ' controls below are filled.
             Select Case mSchedItem.IntervalType
-                Case Enums.ScheduleIntervals.DailyAt
+                Case Enums.ScheduleIntervals.DailyAtTime
                     SetTimePickerTime(mSchedItem.ScheduledTime)
-                Case Enums.ScheduleIntervals.Day
+                Case Enums.ScheduleIntervals.EveryXDay
                     nudInterval.Value = mSchedItem.Interval
-                Case Enums.ScheduleIntervals.Hour
+                Case Enums.ScheduleIntervals.EveryXHour
                     nudInterval.Value = mSchedItem.Interval
-                Case Enums.ScheduleIntervals.Minute
+                Case Enums.ScheduleIntervals.EveryXMinute
                     nudInterval.Value = mSchedItem.Interval
-                Case Enums.ScheduleIntervals.Month
+                Case Enums.ScheduleIntervals.EveryXMonth
                     nudInterval.Value = mSchedItem.Interval
-                Case Enums.ScheduleIntervals.MonthlyAt
+                Case Enums.ScheduleIntervals.MonthlyAtDay
                     For Each S As String In cmbDayOfMonth.Items
                         ' Matches the stored day against the item text. If nothing matches, no day
                         ' is selected.
@@ -98,9 +98,9 @@ Public Class frmAPPSchedulerSettings
                         End If
                     Next
                     SetTimePickerTime(mSchedItem.ScheduledTime)
-                Case Enums.ScheduleIntervals.Week
+                Case Enums.ScheduleIntervals.EveryXWeek
                     nudInterval.Value = mSchedItem.Interval
-                Case Enums.ScheduleIntervals.WeeklyAt
+                Case Enums.ScheduleIntervals.WeeklyAtDay
                     ' For WeeklyAtDay, Interval holds the index into cmbDayofWeek: 0 is Sunday
                     ' through 6 is Saturday, the same numbering as System.DayOfWeek.
                     cmbDayofWeek.SelectedIndex = mSchedItem.Interval
@@ -138,7 +138,7 @@ Public Class frmAPPSchedulerSettings
             Dim ParamArr As New ArrayList
 
             Dim drArray() As DataRow
-            drArray = mDS.Tables("IP").Select("TaskTypeID = " & xNullFunctions.iNull(Enums.TaskTypes.AutoApplicationOfPayments, 1, True) &
+            drArray = mDS.Tables("IP").Select("TaskTypeID = " & xNullFunctions.iNull(Enums.TaskTypes.AppOfPayments, 1, True) &
                                          " AND ParentID = " & xNullFunctions.iNull(mSchedItem.ItemID, 1, True))
 
             For Each dr As DataRow In drArray
@@ -150,7 +150,7 @@ Public Class frmAPPSchedulerSettings
 
             For Each p As SchedulerItemParameter In mSchedItem.Parameters
                 Select Case p.ParamType
-                    Case Enums.SchedulerParamTypes.APPClientID
+                    Case Enums.SchedulerParamTypes.Client
                         For Each as2c As ComboObj In lstSelectedClients.Items
                             ' A ParamValue of -1 means "all clients". It sets chkAllClients, and
                             ' that handler unchecks and disables the list. The test sits inside
@@ -162,7 +162,7 @@ Public Class frmAPPSchedulerSettings
                                 Exit For
                             End If
                         Next
-                    Case Enums.SchedulerParamTypes.APPEmailNotification
+                    Case Enums.SchedulerParamTypes.Email
                         If Not ucEmail.AddExternal(p.ParamValue, p, lsMessage) Then
                             MessageBox.Show(lsMessage, gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                             ' Stopping here skips ucEmail.SetProperties for the remaining
@@ -250,31 +250,31 @@ Public Class frmAPPSchedulerSettings
         Dim mSchedItemParam As SchedulerItemParameter
 
         Select Case mSchedItem.IntervalType
-            Case Enums.ScheduleIntervals.DailyAt
+            Case Enums.ScheduleIntervals.DailyAtTime
                 lShInterval = 0
 
-            Case Enums.ScheduleIntervals.Day
+            Case Enums.ScheduleIntervals.EveryXDay
                 lShInterval = nudInterval.Value
 
-            Case Enums.ScheduleIntervals.Hour
+            Case Enums.ScheduleIntervals.EveryXHour
                 lShInterval = nudInterval.Value
 
-            Case Enums.ScheduleIntervals.Minute
+            Case Enums.ScheduleIntervals.EveryXMinute
                 lShInterval = nudInterval.Value
 
-            Case Enums.ScheduleIntervals.Month
+            Case Enums.ScheduleIntervals.EveryXMonth
                 lShInterval = nudInterval.Value
 
-            Case Enums.ScheduleIntervals.MonthlyAt
+            Case Enums.ScheduleIntervals.MonthlyAtDay
                 ' For MonthlyAtDay, Interval holds the day number 1 to 31 taken from the item
                 ' text.
                 lShInterval = CInt(cmbDayOfMonth.SelectedItem)
 
-            Case Enums.ScheduleIntervals.Week
+            Case Enums.ScheduleIntervals.EveryXWeek
                 lShInterval = nudInterval.Value
 
 
-            Case Enums.ScheduleIntervals.WeeklyAt
+            Case Enums.ScheduleIntervals.WeeklyAtDay
                 ' Stores the day-of-week index, 0 for Sunday through 6 for Saturday, matching what
                 ' LoadData reads back.
                 lShInterval = cmbDayofWeek.SelectedIndex
@@ -288,7 +288,7 @@ Public Class frmAPPSchedulerSettings
         mSchedItem.ItemName = "Application of Payments"
         ' This value is overwritten just below by the state of chkActive.
         mSchedItem.ProcessThisTask = True
-        mSchedItem.TaskType = Enums.TaskTypes.AutoApplicationOfPayments
+        mSchedItem.TaskType = Enums.TaskTypes.AppOfPayments
         If chkActive.Checked Then
             mSchedItem.ProcessThisTask = True
         Else
@@ -298,7 +298,7 @@ Public Class frmAPPSchedulerSettings
         ' cleared below. A saved client that is now unchecked, or that no longer appears in the
         ' list, stays flagged deleted.
         For Each mSchedItemParam In mSchedItem.Parameters
-            If mSchedItemParam.ParamType = Enums.SchedulerParamTypes.APPClientID Then
+            If mSchedItemParam.ParamType = Enums.SchedulerParamTypes.Client Then
                 mSchedItemParam.IsDeleted = True
             End If
         Next
@@ -306,7 +306,7 @@ Public Class frmAPPSchedulerSettings
             'loop through and set everything to deleted
             Dim bAllSelected As Boolean = False
             For Each mSchedItemParam In mSchedItem.Parameters
-                If mSchedItemParam.ParamType = Enums.SchedulerParamTypes.APPClientID Then
+                If mSchedItemParam.ParamType = Enums.SchedulerParamTypes.Client Then
                     If CDbl(mSchedItemParam.ParamValue) <> -1 Then
                         mSchedItemParam.IsDeleted = True
                     Else
@@ -320,9 +320,9 @@ Public Class frmAPPSchedulerSettings
             ' parameter.
             If bAllSelected = False Then
                 mSchedItemParam = New SchedulerItemParameter
-                mSchedItemParam.ParamType = Enums.SchedulerParamTypes.APPClientID
+                mSchedItemParam.ParamType = Enums.SchedulerParamTypes.Client
                 mSchedItemParam.ParamValue = CStr(-1)
-                mSchedItemParam.TaskTypeID = Enums.TaskTypes.AutoApplicationOfPayments
+                mSchedItemParam.TaskTypeID = Enums.TaskTypes.AppOfPayments
                 mSchedItem.Parameters.Add(mSchedItemParam)
             End If
 
@@ -331,7 +331,7 @@ Public Class frmAPPSchedulerSettings
             For Each item In lstSelectedClients.CheckedItems
                 Dim foundClient As Boolean = False
                 For Each mSchedItemParam In mSchedItem.Parameters
-                    If mSchedItemParam.ParamType = Enums.SchedulerParamTypes.APPClientID Then
+                    If mSchedItemParam.ParamType = Enums.SchedulerParamTypes.Client Then
                         ' An already-saved parameter for a checked client is revived instead of
                         ' being duplicated.
                         If xNullFunctions.iNull(mSchedItemParam.ParamValue, 0, True) = item.ID Then
@@ -343,10 +343,10 @@ Public Class frmAPPSchedulerSettings
                 Next
                 If Not foundClient Then
                     mSchedItemParam = New SchedulerItemParameter
-                    mSchedItemParam.ParamType = Enums.SchedulerParamTypes.APPClientID
+                    mSchedItemParam.ParamType = Enums.SchedulerParamTypes.Client
                     mSchedItemParam.ParamValue = CStr(item.ID)
                     mSchedItemParam.ParamValue2 = CStr(xNullFunctions.iNull(item.Tag, 0, True))
-                    mSchedItemParam.TaskTypeID = Enums.TaskTypes.AutoApplicationOfPayments
+                    mSchedItemParam.TaskTypeID = Enums.TaskTypes.AppOfPayments
                     mSchedItem.Parameters.Add(mSchedItemParam)
                 End If
             Next
@@ -354,7 +354,7 @@ Public Class frmAPPSchedulerSettings
         ' The email rows follow the same pattern. All are flagged deleted, then rows tied to a
         ' loaded parameter are revived and updated, and untagged rows become new parameters.
         For Each mSchedItemParam In mSchedItem.Parameters
-            If mSchedItemParam.ParamType = Enums.SchedulerParamTypes.APPEmailNotification Then
+            If mSchedItemParam.ParamType = Enums.SchedulerParamTypes.Email Then
                 mSchedItemParam.IsDeleted = True
             End If
         Next
@@ -366,9 +366,9 @@ Public Class frmAPPSchedulerSettings
                 CType(r.Tag, SchedulerItemParameter).ParamValue = xNullFunctions.sNull(ucEmail.GetCellValue(r, 0), 0, True)
             Else
                 mSchedItemParam = New SchedulerItemParameter
-                mSchedItemParam.ParamType = Enums.SchedulerParamTypes.APPEmailNotification
+                mSchedItemParam.ParamType = Enums.SchedulerParamTypes.Email
                 mSchedItemParam.ParamValue = xNullFunctions.sNull(ucEmail.GetCellValue(r, 0), 0, True)
-                mSchedItemParam.TaskTypeID = Enums.TaskTypes.AutoApplicationOfPayments
+                mSchedItemParam.TaskTypeID = Enums.TaskTypes.AppOfPayments
                 mSchedItem.Parameters.Add(mSchedItemParam)
             End If
         Next
@@ -396,7 +396,7 @@ Public Class frmAPPSchedulerSettings
 
 
         Select Case CType(ci.ID, Enums.ScheduleIntervals)
-            Case Enums.ScheduleIntervals.DailyAt
+            Case Enums.ScheduleIntervals.DailyAtTime
                 lblTimeOfDay.Visible = True
                 pnlTimePicker.Visible = True
 
@@ -405,34 +405,34 @@ Public Class frmAPPSchedulerSettings
                 lblTimeOfDay.Location = lblLoc1.Location
                 pnlTimePicker.Location = New Point(cmbDayOfMonth.Left, lblLoc1.Bottom + 2)
 
-            Case Enums.ScheduleIntervals.Day
+            Case Enums.ScheduleIntervals.EveryXDay
                 nudInterval.Visible = True
                 lblInterval.Visible = True
 
                 lblInterval.Location = lblLoc1.Location
                 nudInterval.Location = New Point(cmbDayOfMonth.Left, lblLoc1.Bottom + 2)
 
-            Case Enums.ScheduleIntervals.Hour
+            Case Enums.ScheduleIntervals.EveryXHour
                 nudInterval.Visible = True
                 lblInterval.Visible = True
 
                 lblInterval.Location = lblLoc1.Location
                 nudInterval.Location = New Point(cmbDayOfMonth.Left, lblLoc1.Bottom + 2)
-            Case Enums.ScheduleIntervals.Minute
-                nudInterval.Visible = True
-                lblInterval.Visible = True
-
-                lblInterval.Location = lblLoc1.Location
-                nudInterval.Location = New Point(cmbDayOfMonth.Left, lblLoc1.Bottom + 2)
-
-            Case Enums.ScheduleIntervals.Month
+            Case Enums.ScheduleIntervals.EveryXMinute
                 nudInterval.Visible = True
                 lblInterval.Visible = True
 
                 lblInterval.Location = lblLoc1.Location
                 nudInterval.Location = New Point(cmbDayOfMonth.Left, lblLoc1.Bottom + 2)
 
-            Case Enums.ScheduleIntervals.MonthlyAt
+            Case Enums.ScheduleIntervals.EveryXMonth
+                nudInterval.Visible = True
+                lblInterval.Visible = True
+
+                lblInterval.Location = lblLoc1.Location
+                nudInterval.Location = New Point(cmbDayOfMonth.Left, lblLoc1.Bottom + 2)
+
+            Case Enums.ScheduleIntervals.MonthlyAtDay
                 lblDayOfMonth.Visible = True
                 cmbDayOfMonth.Visible = True
 
@@ -444,14 +444,14 @@ Public Class frmAPPSchedulerSettings
                 lblTimeOfDay.Location = lblSecondLoc.Location
                 pnlTimePicker.Location = New Point(cmbDayOfMonth.Left, lblSecondLoc.Bottom + 2)
 
-            Case Enums.ScheduleIntervals.Week
+            Case Enums.ScheduleIntervals.EveryXWeek
                 nudInterval.Visible = True
                 lblInterval.Visible = True
 
                 lblInterval.Location = lblLoc1.Location
                 nudInterval.Location = New Point(cmbDayOfMonth.Left, lblLoc1.Bottom + 2)
 
-            Case Enums.ScheduleIntervals.WeeklyAt
+            Case Enums.ScheduleIntervals.WeeklyAtDay
                 lblDayOfWeek.Visible = True
                 cmbDayofWeek.Visible = True
 

@@ -118,17 +118,17 @@ Public Class frmBankStatementSchedulerSettings
             ' weekday index where 0 is Sunday. btnSave_Click writes it back the same way, so
             ' change both together.
             Select Case mSchedItem.IntervalType
-                Case Enums.ScheduleIntervals.DailyAt
+                Case Enums.ScheduleIntervals.DailyAtSpecificTime
                     SetTimePickerTime(mSchedItem.ScheduledTime)
-                Case Enums.ScheduleIntervals.Day
+                Case Enums.ScheduleIntervals.DaysAfterLastRun
                     nudInterval.Value = mSchedItem.Interval
-                Case Enums.ScheduleIntervals.Hour
+                Case Enums.ScheduleIntervals.HoursAfterLastRun
                     nudInterval.Value = mSchedItem.Interval
-                Case Enums.ScheduleIntervals.Minute
+                Case Enums.ScheduleIntervals.MinutesAfterLastRun
                     nudInterval.Value = mSchedItem.Interval
-                Case Enums.ScheduleIntervals.Month
+                Case Enums.ScheduleIntervals.MonthsAfterLastRun
                     nudInterval.Value = mSchedItem.Interval
-                Case Enums.ScheduleIntervals.MonthlyAt
+                Case Enums.ScheduleIntervals.MonthlyAtSpecificTimeAndDay
                     For Each strItem As String In cmbDayOfMonth.Items
                         If AlmeVo.xNullFunctions.iNull(strItem, 0, True) = mSchedItem.Interval Then
                             cmbDayOfMonth.SelectedItem = strItem
@@ -136,9 +136,9 @@ Public Class frmBankStatementSchedulerSettings
                         End If
                     Next
                     SetTimePickerTime(mSchedItem.ScheduledTime)
-                Case Enums.ScheduleIntervals.Week
+                Case Enums.ScheduleIntervals.WeeksAfterLastRun
                     nudInterval.Value = mSchedItem.Interval
-                Case Enums.ScheduleIntervals.WeeklyAt
+                Case Enums.ScheduleIntervals.WeeklyAtSpecificTimeAndDay
                     ' The stored value is used directly as the list index, so it must lie between
                     ' 0 and 6.
                     cmbDayofWeek.SelectedIndex = mSchedItem.Interval
@@ -174,7 +174,7 @@ Public Class frmBankStatementSchedulerSettings
             ' whose ParentID is this item's ID. btnSave_Click then updates these same objects in
             ' place.
             mSchedItem.Parameters.Clear()
-            For Each dr As DataRow In mDS.Tables("IP").Select("TaskTypeID = " & xNullFunctions.iNull(Enums.TaskTypes.RetrieveBankStatements, 1, True) & " AND ParentID = " & xNullFunctions.iNull(mSchedItem.ItemID, 1, True))
+            For Each dr As DataRow In mDS.Tables("IP").Select("TaskTypeID = " & xNullFunctions.iNull(Enums.TaskTypes.DownloadStatement, 1, True) & " AND ParentID = " & xNullFunctions.iNull(mSchedItem.ItemID, 1, True))
                 Dim schedparam As New SchedulerItemParameter(dr)
                 SchedParams.Add(schedparam)
             Next
@@ -183,26 +183,26 @@ Public Class frmBankStatementSchedulerSettings
             For Each ptr As SchedulerItemParameter In mSchedItem.Parameters
                 Select Case ptr.ParamType
 
-                    Case Enums.SchedulerParamTypes.BankStatementBankType
+                    Case Enums.SchedulerParamTypes.BankTypeID
                         For Each il As ListItem In cmbBanks.Items
                             If il.Value = AlmeVo.xNullFunctions.iNull(ptr.ParamValue, 0, True) Then
                                 cmbBanks.SelectedItem = il
                                 Exit For
                             End If
                         Next
-                    Case Enums.SchedulerParamTypes.BankStatementSFTPHostName
+                    Case Enums.SchedulerParamTypes.Server_Hostname
                         txtHostName.Text = AlmeVo.xNullFunctions.sNull(ptr.ParamValue, 0, True)
-                    Case Enums.SchedulerParamTypes.BankStatementSFTPUsername
+                    Case Enums.SchedulerParamTypes.Server_User_Name
                         txtUsername.Text = AlmeVo.xNullFunctions.sNull(ptr.ParamValue, 0, True)
-                    Case Enums.SchedulerParamTypes.BankStatementSFTPPassword
+                    Case Enums.SchedulerParamTypes.Server_User_Password
                         txtPassword.Text = AlmeVo.xNullFunctions.sNull(ptr.ParamValue, 0, True)
-                    Case Enums.SchedulerParamTypes.BankStatementSFTPPort
+                    Case Enums.SchedulerParamTypes.Server_Port
                         txtPort.Text = AlmeVo.xNullFunctions.sNull(ptr.ParamValue, 0, True)
 
-                    Case Enums.SchedulerParamTypes.BankStatementDirectory
+                    Case Enums.SchedulerParamTypes.Server_Upload_Directory_Path
                         txtFileDirectory.Text = AlmeVo.xNullFunctions.sNull(ptr.ParamValue, 0, True)
 
-                    Case Enums.SchedulerParamTypes.BankStatementEmailNotification
+                    Case Enums.SchedulerParamTypes.Email_Notification
                         ' A rejected address stops loading here: later parameters are not applied
                         ' and SetProperties is skipped.
                         Dim bsIsValid As Boolean = ucEmail.AddExternal(ptr.ParamValue, ptr, strerror)
@@ -210,7 +210,7 @@ Public Class frmBankStatementSchedulerSettings
                             MessageBox.Show(strerror, AlmeVo.Globals.gBrandName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                             Exit Sub
                         End If
-                    Case Enums.SchedulerParamTypes.BankStatementFileOutputType
+                    Case Enums.SchedulerParamTypes.Server_Type
                         ' Server_Type may hold the text "True" or "False". These become 1 and 0
                         ' before the ID lookup, so "True" selects SFTP and "False" selects the
                         ' server-folder entry, which exists only for non-web users.
@@ -229,7 +229,7 @@ Public Class frmBankStatementSchedulerSettings
                                 Exit For
                             End If
                         Next
-                    Case Enums.SchedulerParamTypes.FTPEncryptionType
+                    Case Enums.SchedulerParamTypes.SFTP_Encryption_Type
                         Dim ft As Enums.FTPEncryptionTypes = CType(xNullFunctions.iNull(ptr.ParamValue, 0, True), Enums.FTPEncryptionTypes)
                         For Each cio As ComboObj In cmbFTPEncryptionType.Items
                             If cio.ID = ft Then
@@ -306,23 +306,23 @@ Public Class frmBankStatementSchedulerSettings
             mSchedItem.IntervalType = CType(cmbIntervalType.SelectedItem, ComboObj).ID
 
             Select Case mSchedItem.IntervalType
-                Case Enums.ScheduleIntervals.DailyAt
+                Case Enums.ScheduleIntervals.DailyAtSpecificTime
                     ' Daily runs store 0 here, and their time comes from ScheduledTime.
                     intInterval = 0
-                Case Enums.ScheduleIntervals.Day
+                Case Enums.ScheduleIntervals.DaysAfterLastRun
                     intInterval = nudInterval.Value
-                Case Enums.ScheduleIntervals.Hour
+                Case Enums.ScheduleIntervals.HoursAfterLastRun
                     intInterval = nudInterval.Value
-                Case Enums.ScheduleIntervals.Minute
+                Case Enums.ScheduleIntervals.MinutesAfterLastRun
                     intInterval = nudInterval.Value
-                Case Enums.ScheduleIntervals.Month
+                Case Enums.ScheduleIntervals.MonthsAfterLastRun
                     intInterval = nudInterval.Value
-                Case Enums.ScheduleIntervals.MonthlyAt
+                Case Enums.ScheduleIntervals.MonthlyAtSpecificTimeAndDay
                     ' The day-of-month item is text such as "15" and converts to the number here.
                     intInterval = cmbDayOfMonth.SelectedItem
-                Case Enums.ScheduleIntervals.Week
+                Case Enums.ScheduleIntervals.WeeksAfterLastRun
                     intInterval = nudInterval.Value
-                Case Enums.ScheduleIntervals.WeeklyAt
+                Case Enums.ScheduleIntervals.WeeklyAtSpecificTimeAndDay
                     ' This is the zero-based weekday index, matching LoadData.
                     intInterval = cmbDayofWeek.SelectedIndex
             End Select
@@ -332,12 +332,12 @@ Public Class frmBankStatementSchedulerSettings
             mSchedItem.ScheduledTime = GetTimePickerTime()
             mSchedItem.ItemName = txtItemName.Text
             mSchedItem.ProcessThisTask = chkActive.Checked
-            mSchedItem.TaskType = Enums.TaskTypes.RetrieveBankStatements
+            mSchedItem.TaskType = Enums.TaskTypes.DownloadStatement
             Dim bsFound As Boolean = False
             ' Each parameter type is matched by ParamType, and only the first match is updated in
             ' place. A new parameter is appended only when none exists.
             For Each item As SchedulerItemParameter In mSchedItem.Parameters
-                If item.ParamType = Enums.SchedulerParamTypes.BankStatementBankType Then
+                If item.ParamType = Enums.SchedulerParamTypes.BankTypeID Then
 
 
                     item.ParamValue = xNullFunctions.iNull(CType(cmbBanks.SelectedItem, ListItem).Value, 0, True)
@@ -348,16 +348,16 @@ Public Class frmBankStatementSchedulerSettings
             Next
             If Not bsFound Then
                 Dim si As New SchedulerItemParameter
-                si.ParamType = Enums.SchedulerParamTypes.BankStatementBankType
+                si.ParamType = Enums.SchedulerParamTypes.BankTypeID
                 si.ParamValue = xNullFunctions.iNull(CType(cmbBanks.SelectedItem, ListItem).Value, 0, True)
                 si.IsDeleted = False
-                si.TaskTypeID = Enums.TaskTypes.RetrieveBankStatements
+                si.TaskTypeID = Enums.TaskTypes.DownloadStatement
                 mSchedItem.Parameters.Add(si)
             End If
 
             bsFound = False
             For Each item As SchedulerItemParameter In mSchedItem.Parameters
-                If item.ParamType = Enums.SchedulerParamTypes.BankStatementDirectory Then
+                If item.ParamType = Enums.SchedulerParamTypes.Server_Upload_Directory_Path Then
 
 
                     item.ParamValue = xNullFunctions.sNull(txtFileDirectory.Text, 0, True)
@@ -368,16 +368,16 @@ Public Class frmBankStatementSchedulerSettings
             Next
             If Not bsFound Then
                 Dim si As New SchedulerItemParameter
-                si.ParamType = Enums.SchedulerParamTypes.BankStatementDirectory
+                si.ParamType = Enums.SchedulerParamTypes.Server_Upload_Directory_Path
                 si.ParamValue = xNullFunctions.sNull(txtFileDirectory.Text, 0, True)
                 si.IsDeleted = False
-                si.TaskTypeID = Enums.TaskTypes.RetrieveBankStatements
+                si.TaskTypeID = Enums.TaskTypes.DownloadStatement
                 mSchedItem.Parameters.Add(si)
             End If
 
             bsFound = False
             For Each item As SchedulerItemParameter In mSchedItem.Parameters
-                If item.ParamType = Enums.SchedulerParamTypes.BankStatementFileOutputType Then
+                If item.ParamType = Enums.SchedulerParamTypes.Server_Type Then
 
 
                     item.ParamValue = xNullFunctions.iNull(CType(cmbOutputType.SelectedItem, ComboObj).ID, 0, True)
@@ -388,16 +388,16 @@ Public Class frmBankStatementSchedulerSettings
             Next
             If Not bsFound Then
                 Dim si As New SchedulerItemParameter
-                si.ParamType = Enums.SchedulerParamTypes.BankStatementFileOutputType
+                si.ParamType = Enums.SchedulerParamTypes.Server_Type
                 si.ParamValue = xNullFunctions.iNull(CType(cmbOutputType.SelectedItem, ComboObj).ID, 0, True)
                 si.IsDeleted = False
-                si.TaskTypeID = Enums.TaskTypes.RetrieveBankStatements
+                si.TaskTypeID = Enums.TaskTypes.DownloadStatement
                 mSchedItem.Parameters.Add(si)
             End If
 
             bsFound = False
             For Each item As SchedulerItemParameter In mSchedItem.Parameters
-                If item.ParamType = Enums.SchedulerParamTypes.BankStatementSFTPHostName Then
+                If item.ParamType = Enums.SchedulerParamTypes.Server_Hostname Then
 
 
                     item.ParamValue = xNullFunctions.sNull(txtHostName.Text, 0, True)
@@ -408,16 +408,16 @@ Public Class frmBankStatementSchedulerSettings
             Next
             If Not bsFound Then
                 Dim si As New SchedulerItemParameter
-                si.ParamType = Enums.SchedulerParamTypes.BankStatementSFTPHostName
+                si.ParamType = Enums.SchedulerParamTypes.Server_Hostname
                 si.ParamValue = xNullFunctions.sNull(txtHostName.Text, 0, True)
                 si.IsDeleted = False
-                si.TaskTypeID = Enums.TaskTypes.RetrieveBankStatements
+                si.TaskTypeID = Enums.TaskTypes.DownloadStatement
                 mSchedItem.Parameters.Add(si)
             End If
 
             bsFound = False
             For Each item As SchedulerItemParameter In mSchedItem.Parameters
-                If item.ParamType = Enums.SchedulerParamTypes.BankStatementSFTPPassword Then
+                If item.ParamType = Enums.SchedulerParamTypes.Server_User_Password Then
 
 
                     item.ParamValue = xNullFunctions.sNull(txtPassword.Text, 0, True)
@@ -428,16 +428,16 @@ Public Class frmBankStatementSchedulerSettings
             Next
             If Not bsFound Then
                 Dim si As New SchedulerItemParameter
-                si.ParamType = Enums.SchedulerParamTypes.BankStatementSFTPPassword
+                si.ParamType = Enums.SchedulerParamTypes.Server_User_Password
                 si.ParamValue = xNullFunctions.sNull(txtPassword.Text, 0, True)
                 si.IsDeleted = False
-                si.TaskTypeID = Enums.TaskTypes.RetrieveBankStatements
+                si.TaskTypeID = Enums.TaskTypes.DownloadStatement
                 mSchedItem.Parameters.Add(si)
             End If
 
             bsFound = False
             For Each item As SchedulerItemParameter In mSchedItem.Parameters
-                If item.ParamType = Enums.SchedulerParamTypes.BankStatementSFTPPort Then
+                If item.ParamType = Enums.SchedulerParamTypes.Server_Port Then
 
 
                     ' For FTP and SFTP, IsValidated has already replaced a zero port with 22.
@@ -449,16 +449,16 @@ Public Class frmBankStatementSchedulerSettings
             Next
             If Not bsFound Then
                 Dim si As New SchedulerItemParameter
-                si.ParamType = Enums.SchedulerParamTypes.BankStatementSFTPPort
+                si.ParamType = Enums.SchedulerParamTypes.Server_Port
                 si.ParamValue = xNullFunctions.iNull(txtPort.Text, 0, True)
                 si.IsDeleted = False
-                si.TaskTypeID = Enums.TaskTypes.RetrieveBankStatements
+                si.TaskTypeID = Enums.TaskTypes.DownloadStatement
                 mSchedItem.Parameters.Add(si)
             End If
 
             bsFound = False
             For Each item As SchedulerItemParameter In mSchedItem.Parameters
-                If item.ParamType = Enums.SchedulerParamTypes.BankStatementSFTPUsername Then
+                If item.ParamType = Enums.SchedulerParamTypes.Server_User_Name Then
 
 
                     item.ParamValue = xNullFunctions.sNull(txtUsername.Text, 0, True)
@@ -469,16 +469,16 @@ Public Class frmBankStatementSchedulerSettings
             Next
             If Not bsFound Then
                 Dim si As New SchedulerItemParameter
-                si.ParamType = Enums.SchedulerParamTypes.BankStatementSFTPUsername
+                si.ParamType = Enums.SchedulerParamTypes.Server_User_Name
                 si.ParamValue = xNullFunctions.sNull(txtUsername.Text, 0, True)
                 si.IsDeleted = False
-                si.TaskTypeID = Enums.TaskTypes.RetrieveBankStatements
+                si.TaskTypeID = Enums.TaskTypes.DownloadStatement
                 mSchedItem.Parameters.Add(si)
             End If
 
             bsFound = False
             For Each item As SchedulerItemParameter In mSchedItem.Parameters
-                If item.ParamType = Enums.SchedulerParamTypes.FTPEncryptionType Then
+                If item.ParamType = Enums.SchedulerParamTypes.SFTP_Encryption_Type Then
                     ' ID 2 is the "(FTPS) FTP over TLS with SSL" entry. For any other output type,
                     ' an existing encryption parameter is flagged IsDeleted and left in the list.
                     If CType(cmbOutputType.SelectedItem, ComboObj).ID = 2 Then
@@ -496,10 +496,10 @@ Public Class frmBankStatementSchedulerSettings
             If bsFound = False Then
                 If CType(cmbOutputType.SelectedItem, ComboObj).ID = 2 Then
                     Dim si As New SchedulerItemParameter
-                    si.ParamType = Enums.SchedulerParamTypes.FTPEncryptionType
+                    si.ParamType = Enums.SchedulerParamTypes.SFTP_Encryption_Type
                     si.ParamValue = xNullFunctions.iNull(CType(cmbFTPEncryptionType.SelectedItem, ComboObj).ID, 0, True)
                     si.IsDeleted = False
-                    si.TaskTypeID = Enums.TaskTypes.RetrieveBankStatements
+                    si.TaskTypeID = Enums.TaskTypes.DownloadStatement
                     mSchedItem.Parameters.Add(si)
                 End If
             End If
@@ -512,9 +512,9 @@ Public Class frmBankStatementSchedulerSettings
                     CType(dr.Tag, SchedulerItemParameter).ParamValue = xNullFunctions.sNull(ucEmail.GetCellValue(dr, 0), 0, True)
                 Else
                     Dim si As New SchedulerItemParameter
-                    si.ParamType = Enums.SchedulerParamTypes.BankStatementEmailNotification
+                    si.ParamType = Enums.SchedulerParamTypes.Email_Notification
                     si.ParamValue = xNullFunctions.sNull(ucEmail.GetCellValue(dr, 0), 0, True)
-                    si.TaskTypeID = Enums.TaskTypes.RetrieveBankStatements
+                    si.TaskTypeID = Enums.TaskTypes.DownloadStatement
                     mSchedItem.Parameters.Add(si)
                 End If
             Next
@@ -551,7 +551,7 @@ Public Class frmBankStatementSchedulerSettings
             ' There is always a selection here, because the constructor selects index 0.
             Select Case CType(cmbOutputType.SelectedItem, ComboObj).ID
 
-                Case Enums.ScheduleItemOutputTypes.FTPoverSSL
+                Case Enums.ScheduleItemOutputTypes.FTPFileLocation
                     If txtHostName.Text.Trim = "" Then
                         erMsg = "You must enter a FTP host name before proceeding."
                         Return False
@@ -567,13 +567,13 @@ Public Class frmBankStatementSchedulerSettings
                 ' For the server-folder type, the folder path is entered in txtHostName, whose
                 ' label changes to "Server Folder Path". This check does not trim, so a value of
                 ' only spaces passes.
-                Case Enums.ScheduleItemOutputTypes.LocalFile
+                Case Enums.ScheduleItemOutputTypes.ServerFileLocation
                     If txtHostName.Text = "" Then
                         erMsg = "You must enter a server file location before proceeding."
                         Return False
                     End If
 
-                Case Enums.ScheduleItemOutputTypes.SFTP
+                Case Enums.ScheduleItemOutputTypes.SFTPFileLocation
                     If txtHostName.Text.Trim = "" Then
                         erMsg = "You must enter a SFTP host name before proceeding."
                         Return False
@@ -609,42 +609,42 @@ Public Class frmBankStatementSchedulerSettings
         lblDayOfWeek.Visible = False
         lblInterval.Visible = False
         Select Case CType(intType.ID, Enums.ScheduleIntervals)
-            Case Enums.ScheduleIntervals.DailyAt
+            Case Enums.ScheduleIntervals.DailyAtSpecificTime
                 lblTimeOfDay.Visible = True
                 pnlTimePicker.Visible = True
                 lblTimeOfDay.Location = lblLoc1.Location
                 pnlTimePicker.Location = New Point(cmbDayOfMonth.Left, lblLoc1.Bottom + 2)
 
 
-            Case Enums.ScheduleIntervals.Day
+            Case Enums.ScheduleIntervals.DaysAfterLastRun
                 nudInterval.Visible = True
                 lblInterval.Visible = True
                 lblInterval.Location = lblLoc1.Location
                 nudInterval.Location = New Point(cmbDayOfMonth.Left, lblLoc1.Bottom + 2)
 
 
-            Case Enums.ScheduleIntervals.Hour
+            Case Enums.ScheduleIntervals.HoursAfterLastRun
                 nudInterval.Visible = True
                 lblInterval.Visible = True
                 lblInterval.Location = lblLoc1.Location
                 nudInterval.Location = New Point(cmbDayOfMonth.Left, lblLoc1.Bottom + 2)
 
 
-            Case Enums.ScheduleIntervals.Minute
+            Case Enums.ScheduleIntervals.MinutesAfterLastRun
                 nudInterval.Visible = True
                 lblInterval.Visible = True
                 lblInterval.Location = lblLoc1.Location
                 nudInterval.Location = New Point(cmbDayOfMonth.Left, lblLoc1.Bottom + 2)
 
 
-            Case Enums.ScheduleIntervals.Month
+            Case Enums.ScheduleIntervals.MonthsAfterLastRun
                 nudInterval.Visible = True
                 lblInterval.Visible = True
                 lblInterval.Location = lblLoc1.Location
                 nudInterval.Location = New Point(cmbDayOfMonth.Left, lblLoc1.Bottom + 2)
 
 
-            Case Enums.ScheduleIntervals.MonthlyAt
+            Case Enums.ScheduleIntervals.MonthlyAtSpecificTimeAndDay
                 lblDayOfMonth.Visible = True
                 cmbDayOfMonth.Visible = True
                 lblDayOfMonth.Location = lblLoc1.Location
@@ -656,14 +656,14 @@ Public Class frmBankStatementSchedulerSettings
                 pnlTimePicker.Location = New Point(cmbDayOfMonth.Left, lblSecondLoc.Bottom + 2)
 
 
-            Case Enums.ScheduleIntervals.Week
+            Case Enums.ScheduleIntervals.WeeksAfterLastRun
                 nudInterval.Visible = True
                 lblInterval.Visible = True
                 lblInterval.Location = lblLoc1.Location
                 nudInterval.Location = New Point(cmbDayOfMonth.Left, lblLoc1.Bottom + 2)
 
 
-            Case Enums.ScheduleIntervals.WeeklyAt
+            Case Enums.ScheduleIntervals.WeeklyAtSpecificTimeAndDay
                 lblDayOfWeek.Visible = True
                 cmbDayofWeek.Visible = True
                 lblDayOfWeek.Location = lblLoc1.Location
@@ -706,7 +706,7 @@ Public Class frmBankStatementSchedulerSettings
     ''' </summary>
     Private Sub rdoFileLocation_CheckedChanged(sender As Object, e As EventArgs) Handles cmbOutputType.SelectedIndexChanged
         Select Case CType(cmbOutputType.SelectedItem, ComboObj).ID
-            Case Enums.ScheduleItemOutputTypes.FTPoverSSL
+            Case Enums.ScheduleItemOutputTypes.FTPFileLocation
                 lblEncryption.Visible = True
                 cmbFTPEncryptionType.Visible = True
                 lblFTPPassword.Visible = True
@@ -717,7 +717,7 @@ Public Class frmBankStatementSchedulerSettings
                 lblServerFileMessage.Visible = False
                 lblPort.Visible = True
                 txtPort.Visible = True
-            Case Enums.ScheduleItemOutputTypes.LocalFile
+            Case Enums.ScheduleItemOutputTypes.ServerFileLocation
                 lblEncryption.Visible = False
                 cmbFTPEncryptionType.Visible = False
                 lblFTPPassword.Visible = False
@@ -728,7 +728,7 @@ Public Class frmBankStatementSchedulerSettings
                 lblServerFileMessage.Visible = True
                 lblPort.Visible = False
                 txtPort.Visible = False
-            Case Enums.ScheduleItemOutputTypes.SFTP
+            Case Enums.ScheduleItemOutputTypes.SFTPFileLocation
                 lblEncryption.Visible = False
                 cmbFTPEncryptionType.Visible = False
                 lblFTPPassword.Visible = True

@@ -41,9 +41,9 @@ Partial Public Class FrmCouponQueueSchedulerSettings
         cmbFTPEncryptionType.DropDownStyle = ComboBoxStyle.DropDownList
         cmbFTPEncryptionType.SelectedIndex = 0
 
-        cmbOutputType.Items.Add(New ComboObj(CInt(Enums.ScheduleItemOutputTypes.SFTP), "SFTP over SSH"))
+        cmbOutputType.Items.Add(New ComboObj(CInt(Enums.ScheduleItemOutputTypes.SFTPSSH), "SFTP over SSH"))
 
-        cmbOutputType.Items.Add(New ComboObj(CInt(Enums.ScheduleItemOutputTypes.FTPoverSSL), "(FTPS) FTP over TLS with SSL"))
+        cmbOutputType.Items.Add(New ComboObj(CInt(Enums.ScheduleItemOutputTypes.FTPS), "(FTPS) FTP over TLS with SSL"))
 
         ' Web connections whose URL matches one of these hosts set mWebUser. For those users the
         ' server-folder output type and the hour and minute intervals are not offered.
@@ -54,7 +54,7 @@ Partial Public Class FrmCouponQueueSchedulerSettings
         End If
 
         If Not mWebUser Then
-            cmbOutputType.Items.Add(New ComboObj(CInt(Enums.ScheduleItemOutputTypes.LocalFile), "Server File Location"))
+            cmbOutputType.Items.Add(New ComboObj(CInt(Enums.ScheduleItemOutputTypes.File), "Server File Location"))
         End If
 
         ' Selecting the first output type runs the output type handler, so the credential fields
@@ -71,20 +71,20 @@ Partial Public Class FrmCouponQueueSchedulerSettings
     Private Sub LoadData()
         Try
             chkAllClients.Checked = False
-            cmbIntervalType.Items.Add(New ComboObj(CInt(Enums.ScheduleIntervals.DailyAt), "Daily at specified time"))
-            cmbIntervalType.Items.Add(New ComboObj(CInt(Enums.ScheduleIntervals.Day), "Every 'x' day(s)"))
+            cmbIntervalType.Items.Add(New ComboObj(CInt(Enums.ScheduleIntervals.Daily_at_specified_time), "Daily at specified time"))
+            cmbIntervalType.Items.Add(New ComboObj(CInt(Enums.ScheduleIntervals.Every_X_days), "Every 'x' day(s)"))
 
             If Not mWebUser Then
-                cmbIntervalType.Items.Add(New ComboObj(CInt(Enums.ScheduleIntervals.Hour), "Every 'x' hour(s)"))
+                cmbIntervalType.Items.Add(New ComboObj(CInt(Enums.ScheduleIntervals.Every_X_hours), "Every 'x' hour(s)"))
             End If
             If Not mWebUser Then
-                cmbIntervalType.Items.Add(New ComboObj(CInt(Enums.ScheduleIntervals.Minute), "Every 'x' minute(s)"))
+                cmbIntervalType.Items.Add(New ComboObj(CInt(Enums.ScheduleIntervals.Every_X_minutes), "Every 'x' minute(s)"))
             End If
 
-            cmbIntervalType.Items.Add(New ComboObj(CInt(Enums.ScheduleIntervals.Month), "Every 'x' month(s)"))
-            cmbIntervalType.Items.Add(New ComboObj(CInt(Enums.ScheduleIntervals.MonthlyAt), "Monthly at specified day/time"))
-            cmbIntervalType.Items.Add(New ComboObj(CInt(Enums.ScheduleIntervals.Week), "Every 'x' week(s)"))
-            cmbIntervalType.Items.Add(New ComboObj(CInt(Enums.ScheduleIntervals.WeeklyAt), "Weekly at specified day/time"))
+            cmbIntervalType.Items.Add(New ComboObj(CInt(Enums.ScheduleIntervals.Every_X_months), "Every 'x' month(s)"))
+            cmbIntervalType.Items.Add(New ComboObj(CInt(Enums.ScheduleIntervals.Every_X_month_at_specified_time), "Monthly at specified day/time"))
+            cmbIntervalType.Items.Add(New ComboObj(CInt(Enums.ScheduleIntervals.Every_X_weeks), "Every 'x' week(s)"))
+            cmbIntervalType.Items.Add(New ComboObj(CInt(Enums.ScheduleIntervals.Every_X_week_at_specified_time), "Weekly at specified day/time"))
 
             For Each cmb As ComboObj In cmbIntervalType.Items
                 ' Selecting the item raises cmbIntervalType_SelectedIndexChanged, which shows and
@@ -105,26 +105,26 @@ Partial Public Class FrmCouponQueueSchedulerSettings
             Next
 
             Select Case mSchedItem.IntervalType
-                Case Enums.ScheduleIntervals.DailyAt
+                Case Enums.ScheduleIntervals.Daily_at_specified_time
                     SetTimePickerTime(mSchedItem.ScheduledTime)
 
-                Case Enums.ScheduleIntervals.Day
+                Case Enums.ScheduleIntervals.Every_X_days
                     nudInterval.Value = CDec(mSchedItem.Interval)
 
 
-                Case Enums.ScheduleIntervals.Hour
+                Case Enums.ScheduleIntervals.Every_X_hours
                     nudInterval.Value = CDec(mSchedItem.Interval)
 
 
-                Case Enums.ScheduleIntervals.Minute
+                Case Enums.ScheduleIntervals.Every_X_minutes
                     nudInterval.Value = CInt(mSchedItem.Interval)
 
 
-                Case Enums.ScheduleIntervals.Month
+                Case Enums.ScheduleIntervals.Every_X_months
                     nudInterval.Value = CInt(mSchedItem.Interval)
 
 
-                Case Enums.ScheduleIntervals.MonthlyAt
+                Case Enums.ScheduleIntervals.Every_X_month_at_specified_time
                     ' For the monthly-at-time type, Interval holds the day of the month, from 1 to
                     ' 31. Items are strings, so each is converted before comparing.
                     For Each cmb As String In cmbDayOfMonth.Items
@@ -135,10 +135,10 @@ Partial Public Class FrmCouponQueueSchedulerSettings
                     Next
                     SetTimePickerTime(mSchedItem.ScheduledTime)
 
-                Case Enums.ScheduleIntervals.Week
+                Case Enums.ScheduleIntervals.Every_X_weeks
                     nudInterval.Value = CInt(mSchedItem.Interval)
 
-                Case Enums.ScheduleIntervals.WeeklyAt
+                Case Enums.ScheduleIntervals.Every_X_week_at_specified_time
                     ' For the weekly type, Interval holds the day-of-week index. The list runs
                     ' from 0 = Sunday to 6 = Saturday.
                     cmbDayofWeek.SelectedIndex = mSchedItem.Interval
@@ -183,7 +183,7 @@ Partial Public Class FrmCouponQueueSchedulerSettings
             ' queue task type whose ParentID is this item's ItemID. Parameters already held on
             ' mSchedItem are cleared, so only stored rows survive into the editor and into the
             ' save.
-            For Each dr As DataRow In mDS.Tables("IP").Select("TaskTypeID = " & AlmeVo.xNullFunctions.iNull(Enums.TaskTypes.GenerateCouponQueueFiles, 1, True) & " AND ParentID = " & AlmeVo.xNullFunctions.iNull(mSchedItem.ItemID, 1, True))
+            For Each dr As DataRow In mDS.Tables("IP").Select("TaskTypeID = " & AlmeVo.xNullFunctions.iNull(Enums.TaskTypes.LockboxCouponQueue, 1, True) & " AND ParentID = " & AlmeVo.xNullFunctions.iNull(mSchedItem.ItemID, 1, True))
                 Dim pt As Enums.SchedulerParamTypes = CInt(AlmeVo.xNullFunctions.iNull(dr("ParamType"), 0, True))
                 Dim si As New SchedulerItemParameter(dr)
                 al.Add(si)
@@ -192,7 +192,7 @@ Partial Public Class FrmCouponQueueSchedulerSettings
             mSchedItem.Parameters = al
             For Each sp As SchedulerItemParameter In mSchedItem.Parameters
                 Select Case sp.ParamType
-                    Case Enums.SchedulerParamTypes.CouponQueueClientID
+                    Case Enums.SchedulerParamTypes.LockboxClient
                         ' A LockboxClient value of -1 means every client. The save writes the same
                         ' -1 marker when chkAllClients is checked.
                         If AlmeVo.xNullFunctions.iNull(sp.ParamValue, 0, True) = -1 Then
@@ -208,15 +208,15 @@ Partial Public Class FrmCouponQueueSchedulerSettings
                                 Exit For
                             End If
                         Next
-                    Case Enums.SchedulerParamTypes.CouponQueueSFTPHostName
+                    Case Enums.SchedulerParamTypes.FTPHostName
                         txtHostName.Text = AlmeVo.xNullFunctions.sNull(sp.ParamValue, 0, True)
-                    Case Enums.SchedulerParamTypes.CouponQueueSFTPUserName
+                    Case Enums.SchedulerParamTypes.FTPLogin
                         txtUsername.Text = AlmeVo.xNullFunctions.sNull(sp.ParamValue, 0, True)
-                    Case Enums.SchedulerParamTypes.CouponQueueSFTPPassword
+                    Case Enums.SchedulerParamTypes.FTPPassword
                         txtPassword.Text = AlmeVo.xNullFunctions.sNull(sp.ParamValue, 0, True)
-                    Case Enums.SchedulerParamTypes.CouponQueueSFTPPort
+                    Case Enums.SchedulerParamTypes.FTPPort
                         txtPort.Text = AlmeVo.xNullFunctions.sNull(sp.ParamValue, 0, True)
-                    Case Enums.SchedulerParamTypes.CouponQueueEmailNotification
+                    Case Enums.SchedulerParamTypes.Email
                         ' Each stored address is handed to ucEmail together with its parameter. A
                         ' failure stops loading the remaining parameters.
                         If Not ucEmail.AddExternal(sp.ParamValue, sp, sErMsg) Then
@@ -224,7 +224,7 @@ Partial Public Class FrmCouponQueueSchedulerSettings
                             Exit Sub
                         End If
 
-                    Case Enums.SchedulerParamTypes.CouponQueueFileOutputType
+                    Case Enums.SchedulerParamTypes.ExportLetterFileValue
                         ' Stored values of "True" and "False" become 1 and 0 here, so they map to
                         ' an output type ID in the loop below.
                         If sp.ParamValue = "True" Then
@@ -242,7 +242,7 @@ Partial Public Class FrmCouponQueueSchedulerSettings
                             End If
                         Next
 
-                    Case Enums.SchedulerParamTypes.FTPEncryptionType
+                    Case Enums.SchedulerParamTypes.FTPEncryption
                         Dim EncryptionType As Enums.FTPEncryptionTypes = CInt(AlmeVo.xNullFunctions.iNull(sp.ParamValue, 0, True))
                         For Each cmb As ComboObj In cmbFTPEncryptionType.Items
                             If cmb.ID = EncryptionType Then
@@ -250,11 +250,11 @@ Partial Public Class FrmCouponQueueSchedulerSettings
                                 Exit For
                             End If
                         Next
-                    Case Enums.SchedulerParamTypes.CouponQueueFileNameConvention
+                    Case Enums.SchedulerParamTypes.LockboxFilenameConvention
                         txtNamingConvention.Text = AlmeVo.xNullFunctions.sNull(sp.ParamValue, 0, True)
-                    Case Enums.SchedulerParamTypes.CouponQueueSFTPDirectory
+                    Case Enums.SchedulerParamTypes.FTPRemoteDirectory
                         txtOutputFileDirectory.Text = AlmeVo.xNullFunctions.sNull(sp.ParamValue, 0, True)
-                    Case Enums.SchedulerParamTypes.CouponQueueFileDirectory
+                    Case Enums.SchedulerParamTypes.LockboxDataFormatType
                 End Select
             Next
 
@@ -322,23 +322,23 @@ Partial Public Class FrmCouponQueueSchedulerSettings
         Dim interval As Integer = 0
 
         Select Case mSchedItem.IntervalType
-            Case Enums.ScheduleIntervals.DailyAt
+            Case Enums.ScheduleIntervals.Daily_at_specified_time
                 ' The daily type uses only ScheduledTime, so Interval is 0.
                 interval = 0
-            Case Enums.ScheduleIntervals.Day
+            Case Enums.ScheduleIntervals.Every_X_days
                 interval = Convert.ToInt32(nudInterval.Value)
-            Case Enums.ScheduleIntervals.Hour
+            Case Enums.ScheduleIntervals.Every_X_hours
                 interval = Convert.ToInt32(nudInterval.Value)
-            Case Enums.ScheduleIntervals.Minute
+            Case Enums.ScheduleIntervals.Every_X_minutes
                 interval = Convert.ToInt32(nudInterval.Value)
-            Case Enums.ScheduleIntervals.Month
+            Case Enums.ScheduleIntervals.Every_X_months
                 interval = Convert.ToInt32(nudInterval.Value)
-            Case Enums.ScheduleIntervals.MonthlyAt
+            Case Enums.ScheduleIntervals.Every_X_month_at_specified_time
                 ' The day of month is stored as Interval. Example: selecting "15" saves 15.
                 interval = CInt(cmbDayOfMonth.SelectedItem)
-            Case Enums.ScheduleIntervals.Week
+            Case Enums.ScheduleIntervals.Every_X_weeks
                 interval = Convert.ToInt32(nudInterval.Value)
-            Case Enums.ScheduleIntervals.WeeklyAt
+            Case Enums.ScheduleIntervals.Every_X_week_at_specified_time
                 ' The day of week is stored as its list index. Example: Wednesday saves 3.
                 interval = cmbDayofWeek.SelectedIndex
         End Select
@@ -350,7 +350,7 @@ Partial Public Class FrmCouponQueueSchedulerSettings
         mSchedItem.ItemName = "CouponQueue Output"
         mSchedItem.ProcessThisTask = True
 
-        mSchedItem.TaskType = Enums.TaskTypes.GenerateCouponQueueFiles
+        mSchedItem.TaskType = Enums.TaskTypes.LockboxCouponQueue
 
         ' The Active box decides the stored flag. The True written just above is replaced here.
         If chkActive.Checked Then
@@ -378,25 +378,25 @@ Partial Public Class FrmCouponQueueSchedulerSettings
         ' that is not found sets no flag, and a new parameter is appended for it below.
         For Each sp As SchedulerItemParameter In mSchedItem.Parameters
             Select Case sp.ParamType
-                Case Enums.SchedulerParamTypes.CouponQueueClientID
+                Case Enums.SchedulerParamTypes.LockboxClient
                     sp.IsDeleted = True
-                Case Enums.SchedulerParamTypes.CouponQueueSFTPHostName
+                Case Enums.SchedulerParamTypes.FTPHostName
                     hasHost = True
                     sp.ParamValue = txtHostName.Text
                     sp.IsDeleted = False
-                Case Enums.SchedulerParamTypes.CouponQueueSFTPPort
+                Case Enums.SchedulerParamTypes.FTPPort
                     hasPort = True
                     sp.ParamValue = txtPort.Text
                     sp.IsDeleted = False
-                Case Enums.SchedulerParamTypes.CouponQueueSFTPUserName
+                Case Enums.SchedulerParamTypes.FTPLogin
                     hasUsername = True
                     sp.ParamValue = AlmeVo.xNullFunctions.sNull(txtUsername.Text, 0, True)
                     sp.IsDeleted = False
-                Case Enums.SchedulerParamTypes.CouponQueueSFTPPassword
+                Case Enums.SchedulerParamTypes.FTPPassword
                     hasPassword = True
                     sp.ParamValue = AlmeVo.xNullFunctions.sNull(txtPassword.Text.Trim, 0, True)
                     sp.IsDeleted = False
-                Case Enums.SchedulerParamTypes.FTPEncryptionType
+                Case Enums.SchedulerParamTypes.FTPEncryption
                     ' The encryption value is kept only when the output type ID equals 2. For any
                     ' other output type an existing encryption parameter is marked deleted.
                     ' hasEncryption is still set so no new one is added.
@@ -408,96 +408,96 @@ Partial Public Class FrmCouponQueueSchedulerSettings
                         hasEncryption = True
                         sp.IsDeleted = True
                     End If
-                Case Enums.SchedulerParamTypes.CouponQueueFileNameConvention
+                Case Enums.SchedulerParamTypes.LockboxFilenameConvention
                     hasNamingConvention = True
                     sp.ParamValue = AlmeVo.xNullFunctions.sNull(txtNamingConvention.Text.Trim, 0, True)
                     sp.IsDeleted = False
-                Case Enums.SchedulerParamTypes.CouponQueueSFTPDirectory
+                Case Enums.SchedulerParamTypes.FTPRemoteDirectory
                     hasOutPutFileDirectory = True
                     sp.ParamValue = AlmeVo.xNullFunctions.sNull(txtOutputFileDirectory.Text.Trim, 0, True)
                     sp.IsDeleted = False
-                Case Enums.SchedulerParamTypes.CouponQueueEmailNotification
-                Case Enums.SchedulerParamTypes.CouponQueueFileDirectory
+                Case Enums.SchedulerParamTypes.Email
+                Case Enums.SchedulerParamTypes.LockboxDataFormatType
             End Select
         Next
 
         If Not hasHost Then
             Dim sp As New SchedulerItemParameter
             sp.IsDeleted = False
-            sp.ParamType = Enums.SchedulerParamTypes.CouponQueueSFTPHostName
+            sp.ParamType = Enums.SchedulerParamTypes.FTPHostName
             sp.ParamValue = AlmeVo.xNullFunctions.sNull(txtHostName.Text, 0, True)
-            sp.TaskTypeID = Enums.TaskTypes.GenerateCouponQueueFiles
+            sp.TaskTypeID = Enums.TaskTypes.LockboxCouponQueue
             mSchedItem.Parameters.Add(sp)
         End If
         If Not hasPort Then
             Dim sp As New SchedulerItemParameter
             sp.IsDeleted = False
-            sp.ParamType = Enums.SchedulerParamTypes.CouponQueueSFTPPort
+            sp.ParamType = Enums.SchedulerParamTypes.FTPPort
             sp.ParamValue = AlmeVo.xNullFunctions.sNull(txtPort.Text, 0, True)
-            sp.TaskTypeID = Enums.TaskTypes.GenerateCouponQueueFiles
+            sp.TaskTypeID = Enums.TaskTypes.LockboxCouponQueue
             mSchedItem.Parameters.Add(sp)
         End If
         If Not hasUsername Then
             Dim sp As New SchedulerItemParameter
             sp.IsDeleted = False
-            sp.ParamType = Enums.SchedulerParamTypes.CouponQueueSFTPUserName
+            sp.ParamType = Enums.SchedulerParamTypes.FTPLogin
             sp.ParamValue = AlmeVo.xNullFunctions.sNull((Me.txtUsername.Text), 0, True)
-            sp.TaskTypeID = Enums.TaskTypes.GenerateCouponQueueFiles
+            sp.TaskTypeID = Enums.TaskTypes.LockboxCouponQueue
             mSchedItem.Parameters.Add(sp)
 
         End If
         If Not hasPassword Then
             Dim sp As New SchedulerItemParameter
             sp.IsDeleted = False
-            sp.ParamType = Enums.SchedulerParamTypes.CouponQueueSFTPPassword
+            sp.ParamType = Enums.SchedulerParamTypes.FTPPassword
             sp.ParamValue = AlmeVo.xNullFunctions.sNull((Me.txtPassword.Text), 0, True)
-            sp.TaskTypeID = Enums.TaskTypes.GenerateCouponQueueFiles
+            sp.TaskTypeID = Enums.TaskTypes.LockboxCouponQueue
             mSchedItem.Parameters.Add(sp)
         End If
         If Not hasTypeSet Then
             Dim sp As New SchedulerItemParameter
             sp.IsDeleted = False
-            sp.ParamType = Enums.SchedulerParamTypes.CouponQueueFileOutputType
+            sp.ParamType = Enums.SchedulerParamTypes.ExportLetterFileValue
             sp.ParamValue = AlmeVo.xNullFunctions.iNull(CType(cmbOutputType.SelectedItem, ComboObj).ID, 0, True)
-            sp.TaskTypeID = Enums.TaskTypes.GenerateCouponQueueFiles
+            sp.TaskTypeID = Enums.TaskTypes.LockboxCouponQueue
             mSchedItem.Parameters.Add(sp)
         End If
         If Not hasEncryption And CType(cmbOutputType.SelectedItem, ComboObj).ID = 2 Then
             Dim sp As New SchedulerItemParameter
             sp.IsDeleted = False
-            sp.ParamType = Enums.SchedulerParamTypes.FTPEncryptionType
+            sp.ParamType = Enums.SchedulerParamTypes.FTPEncryption
             sp.ParamValue = AlmeVo.xNullFunctions.iNull(CType(cmbFTPEncryptionType.SelectedItem, ComboObj).ID, 0, True)
-            sp.TaskTypeID = Enums.TaskTypes.GenerateCouponQueueFiles
+            sp.TaskTypeID = Enums.TaskTypes.LockboxCouponQueue
             mSchedItem.Parameters.Add(sp)
         End If
         If Not hasNamingConvention Then
             Dim sp As New SchedulerItemParameter
             sp.IsDeleted = False
-            sp.ParamType = Enums.SchedulerParamTypes.CouponQueueFileNameConvention
+            sp.ParamType = Enums.SchedulerParamTypes.LockboxFilenameConvention
             sp.ParamValue = AlmeVo.xNullFunctions.sNull(txtNamingConvention.Text.Trim, 0, True)
-            sp.TaskTypeID = Enums.TaskTypes.GenerateCouponQueueFiles
+            sp.TaskTypeID = Enums.TaskTypes.LockboxCouponQueue
             mSchedItem.Parameters.Add(sp)
         End If
         If Not hasOutPutFileDirectory Then
             Dim sp As New SchedulerItemParameter
             sp.IsDeleted = False
-            sp.ParamType = Enums.SchedulerParamTypes.CouponQueueSFTPDirectory
+            sp.ParamType = Enums.SchedulerParamTypes.FTPRemoteDirectory
             sp.ParamValue = AlmeVo.xNullFunctions.sNull(txtOutputFileDirectory.Text.Trim, 0, True)
-            sp.TaskTypeID = Enums.TaskTypes.GenerateCouponQueueFiles
+            sp.TaskTypeID = Enums.TaskTypes.LockboxCouponQueue
             mSchedItem.Parameters.Add(sp)
         End If
 
         ' Every client parameter is first marked deleted. The loop below revives those still
         ' checked and adds new ones, so unchecked clients drop out on save.
         For Each sp As SchedulerItemParameter In mSchedItem.Parameters
-            If sp.ParamType = Enums.SchedulerParamTypes.CouponQueueClientID Then
+            If sp.ParamType = Enums.SchedulerParamTypes.LockboxClient Then
                 sp.IsDeleted = True
             End If
         Next
         For Each cbo As SharedObjects.ComboObj In lstSelectedClients.CheckedItems
             Dim booFound As Boolean = False
             For Each sp As SchedulerItemParameter In mSchedItem.Parameters
-                If sp.ParamType = Enums.SchedulerParamTypes.CouponQueueClientID Then
+                If sp.ParamType = Enums.SchedulerParamTypes.LockboxClient Then
                     ' Client parameters are matched on ParamValue equal to the client ID. Example:
                     ' a stored row with value 57 is revived only if client 57 is still checked.
                     If AlmeVo.xNullFunctions.iNull(sp.ParamValue, 0, True) = cbo.ID Then
@@ -511,10 +511,10 @@ Partial Public Class FrmCouponQueueSchedulerSettings
 
             If Not booFound Then
                 Dim sp As New SchedulerItemParameter
-                sp.ParamType = Enums.SchedulerParamTypes.CouponQueueClientID
+                sp.ParamType = Enums.SchedulerParamTypes.LockboxClient
                 sp.ParamValue = cbo.ID
                 sp.ParamValue2 = AlmeVo.xNullFunctions.iNull(cbo.Tag, 0, True)
-                sp.TaskTypeID = Enums.TaskTypes.GenerateCouponQueueFiles
+                sp.TaskTypeID = Enums.TaskTypes.LockboxCouponQueue
                 mSchedItem.Parameters.Add(sp)
             End If
         Next
@@ -523,7 +523,7 @@ Partial Public Class FrmCouponQueueSchedulerSettings
         If chkAllClients.Checked Then
             Dim booFound As Boolean = False
             For Each sp As SchedulerItemParameter In mSchedItem.Parameters
-                If sp.ParamType = Enums.SchedulerParamTypes.CouponQueueClientID Then
+                If sp.ParamType = Enums.SchedulerParamTypes.LockboxClient Then
                     If sp.ParamValue <> -1 Then
                         sp.IsDeleted = True
                     Else
@@ -534,16 +534,16 @@ Partial Public Class FrmCouponQueueSchedulerSettings
             Next
             If Not booFound Then
                 Dim sp As New SchedulerItemParameter
-                sp.ParamType = Enums.SchedulerParamTypes.CouponQueueClientID
+                sp.ParamType = Enums.SchedulerParamTypes.LockboxClient
                 sp.ParamValue = -1
-                sp.TaskTypeID = Enums.TaskTypes.GenerateCouponQueueFiles
+                sp.TaskTypeID = Enums.TaskTypes.LockboxCouponQueue
                 mSchedItem.Parameters.Add(sp)
             End If
         End If
         ' Every e-mail parameter is marked deleted first. Only the rows still in ucEmail are
         ' revived or added, so a removed address is deleted on save.
         For Each sp As SchedulerItemParameter In mSchedItem.Parameters
-            If sp.ParamType = Enums.SchedulerParamTypes.CouponQueueEmailNotification Then
+            If sp.ParamType = Enums.SchedulerParamTypes.Email Then
                 sp.IsDeleted = True
             End If
         Next
@@ -556,9 +556,9 @@ Partial Public Class FrmCouponQueueSchedulerSettings
                 DirectCast(iRow.Tag, SchedulerItemParameter).ParamValue = AlmeVo.xNullFunctions.sNull(ucEmail.GetCellValue(iRow, 0), 0, True)
             Else
                 Dim sp As New SchedulerItemParameter
-                sp.ParamType = Enums.SchedulerParamTypes.CouponQueueEmailNotification
+                sp.ParamType = Enums.SchedulerParamTypes.Email
                 sp.ParamValue = AlmeVo.xNullFunctions.sNull(ucEmail.GetCellValue(iRow, 0), 0, True)
-                sp.TaskTypeID = Enums.TaskTypes.GenerateCouponQueueFiles
+                sp.TaskTypeID = Enums.TaskTypes.LockboxCouponQueue
                 mSchedItem.Parameters.Add(sp)
             End If
         Next
@@ -587,7 +587,7 @@ Partial Public Class FrmCouponQueueSchedulerSettings
         End If
 
         Select Case CType(Me.cmbOutputType.SelectedItem, ComboObj).ID
-            Case Enums.ScheduleItemOutputTypes.FTPoverSSL
+            Case Enums.ScheduleItemOutputTypes.FTPS
                 If txtHostName.Text.Trim = "" Then
                     erMsg = "You must enter a FTP host name before proceeding."
                     Return False
@@ -602,12 +602,12 @@ Partial Public Class FrmCouponQueueSchedulerSettings
                 End If
             ' For the server folder type, txtHostName holds the folder path. Only an empty string
             ' is rejected here, without trimming.
-            Case Enums.ScheduleItemOutputTypes.LocalFile
+            Case Enums.ScheduleItemOutputTypes.File
                 If txtHostName.Text = "" Then
                     erMsg = "You must enter a server file location before proceeding."
                     Return False
                 End If
-            Case Enums.ScheduleItemOutputTypes.SFTP
+            Case Enums.ScheduleItemOutputTypes.SFTPSSH
                 If txtHostName.Text.Trim = "" Then
                     erMsg = "You must enter a SFTP host name before proceeding."
                     Return False
@@ -641,7 +641,7 @@ Partial Public Class FrmCouponQueueSchedulerSettings
         lblInterval.Visible = False
 
         Select Case CType(cbo.ID, Enums.ScheduleIntervals)
-            Case Enums.ScheduleIntervals.DailyAt
+            Case Enums.ScheduleIntervals.Daily_at_specified_time
                 lblTimeOfDay.Visible = True
                 pnlTimePicker.Visible = True
                 ' lblLoc1 and lblSecondLoc mark the first and second rows of the schedule area.
@@ -650,35 +650,35 @@ Partial Public Class FrmCouponQueueSchedulerSettings
                 lblTimeOfDay.Location = Me.lblLoc1.Location
                 pnlTimePicker.Location = New Point(Me.cmbDayOfMonth.Left, Me.lblLoc1.Bottom + 2)
 
-            Case Enums.ScheduleIntervals.Day
+            Case Enums.ScheduleIntervals.Every_X_days
                 nudInterval.Visible = True
                 lblInterval.Visible = True
                 lblInterval.Location = lblLoc1.Location
                 nudInterval.Location = New Point(Me.cmbDayOfMonth.Left, Me.lblLoc1.Bottom + 2)
 
 
-            Case Enums.ScheduleIntervals.Hour
+            Case Enums.ScheduleIntervals.Every_X_hours
                 nudInterval.Visible = True
                 lblInterval.Visible = True
                 lblInterval.Location = lblLoc1.Location
                 nudInterval.Location = New Point(Me.cmbDayOfMonth.Left, Me.lblLoc1.Bottom + 2)
 
 
-            Case Enums.ScheduleIntervals.Minute
+            Case Enums.ScheduleIntervals.Every_X_minutes
                 nudInterval.Visible = True
                 lblInterval.Visible = True
                 lblInterval.Location = lblLoc1.Location
                 nudInterval.Location = New Point(Me.cmbDayOfMonth.Left, Me.lblLoc1.Bottom + 2)
 
 
-            Case Enums.ScheduleIntervals.Month
+            Case Enums.ScheduleIntervals.Every_X_months
                 nudInterval.Visible = True
                 lblInterval.Visible = True
                 lblInterval.Location = lblLoc1.Location
                 nudInterval.Location = New Point(Me.cmbDayOfMonth.Left, Me.lblLoc1.Bottom + 2)
 
 
-            Case Enums.ScheduleIntervals.MonthlyAt
+            Case Enums.ScheduleIntervals.Every_X_month_at_specified_time
                 lblDayOfMonth.Visible = True
                 cmbDayOfMonth.Visible = True
                 lblDayOfMonth.Location = lblLoc1.Location
@@ -692,14 +692,14 @@ Partial Public Class FrmCouponQueueSchedulerSettings
                 pnlTimePicker.Location = New Point(Me.cmbDayOfMonth.Left, Me.lblSecondLoc.Bottom + 2)
 
 
-            Case Enums.ScheduleIntervals.Week
+            Case Enums.ScheduleIntervals.Every_X_weeks
                 nudInterval.Visible = True
                 lblInterval.Visible = True
                 lblInterval.Location = lblLoc1.Location
                 nudInterval.Location = New Point(Me.cmbDayOfMonth.Left, Me.lblLoc1.Bottom + 2)
 
 
-            Case Enums.ScheduleIntervals.WeeklyAt
+            Case Enums.ScheduleIntervals.Every_X_week_at_specified_time
                 lblDayOfWeek.Visible = True
                 cmbDayofWeek.Visible = True
                 lblDayOfWeek.Location = lblLoc1.Location
@@ -743,7 +743,7 @@ Partial Public Class FrmCouponQueueSchedulerSettings
         ' This shows the fields for the chosen output type. Only FTPS shows encryption, and the
         ' server folder type hides port and credentials and relabels the host field.
         Select Case CType(cmbOutputType.SelectedItem, ComboObj).ID
-            Case Enums.ScheduleItemOutputTypes.FTPoverSSL
+            Case Enums.ScheduleItemOutputTypes.FTPS
                 Me.lblEncryption.Visible = True
                 Me.cmbFTPEncryptionType.Visible = True
                 Me.lblFTPPassword.Visible = True
@@ -754,7 +754,7 @@ Partial Public Class FrmCouponQueueSchedulerSettings
                 Me.lblServerFileMessage.Visible = False
                 Me.lblPort.Visible = True
                 Me.txtPort.Visible = True
-            Case Enums.ScheduleItemOutputTypes.LocalFile
+            Case Enums.ScheduleItemOutputTypes.File
                 Me.lblEncryption.Visible = False
                 Me.cmbFTPEncryptionType.Visible = False
                 Me.lblFTPPassword.Visible = False
@@ -765,7 +765,7 @@ Partial Public Class FrmCouponQueueSchedulerSettings
                 Me.lblServerFileMessage.Visible = True
                 Me.lblPort.Visible = False
                 Me.txtPort.Visible = False
-            Case Enums.ScheduleItemOutputTypes.SFTP
+            Case Enums.ScheduleItemOutputTypes.SFTPSSH
                 Me.lblEncryption.Visible = False
                 Me.cmbFTPEncryptionType.Visible = False
                 Me.lblFTPPassword.Visible = True

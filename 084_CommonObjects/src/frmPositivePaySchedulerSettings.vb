@@ -38,8 +38,8 @@ Public Class frmPositivePaySchedulerSettings
         cmbFTPEncryptionType.Items.Clear()
         'default value needs to be first in list
         cmbFTPEncryptionType.Items.Add(New ComboObj(CInt(FTPEncryptionTypes.None), "None"))
-        cmbFTPEncryptionType.Items.Add(New ComboObj(CInt(FTPEncryptionTypes.Explicit), "Require explicit FTP over TLS"))
-        cmbFTPEncryptionType.Items.Add(New ComboObj(CInt(FTPEncryptionTypes.Implicit), "Require implicit FTP over TLS"))
+        cmbFTPEncryptionType.Items.Add(New ComboObj(CInt(FTPEncryptionTypes.ExplicitTLS), "Require explicit FTP over TLS"))
+        cmbFTPEncryptionType.Items.Add(New ComboObj(CInt(FTPEncryptionTypes.ImplicitTLS), "Require implicit FTP over TLS"))
         cmbFTPEncryptionType.DropDownStyle = ComboBoxStyle.DropDownList
         ' Index 0 is "None", which acts as the default when no encryption parameter is stored.
         cmbFTPEncryptionType.SelectedIndex = 0
@@ -106,17 +106,17 @@ Public Class frmPositivePaySchedulerSettings
             ' Interval means different things depending on the type: a count for the "every x"
             ' types, the day of month, or the day-of-week index.
             Select Case mSchedItem.IntervalType
-                Case ScheduleIntervals.DailyAt
+                Case ScheduleIntervals.DailyAtSpecificTime
                     SetTimePickerTime(mSchedItem.ScheduledTime)
-                Case ScheduleIntervals.Day
+                Case ScheduleIntervals.EveryXDay
                     nudInterval.Value = mSchedItem.Interval
-                Case ScheduleIntervals.Hour
+                Case ScheduleIntervals.EveryXHour
                     nudInterval.Value = mSchedItem.Interval
-                Case ScheduleIntervals.Minute
+                Case ScheduleIntervals.EveryXMin
                     nudInterval.Value = mSchedItem.Interval
-                Case ScheduleIntervals.Month
+                Case ScheduleIntervals.EveryXMonth
                     nudInterval.Value = mSchedItem.Interval
-                Case ScheduleIntervals.MonthlyAt
+                Case ScheduleIntervals.MonthlyAtSpecifiedTime
                     For Each ddl As String In cmbDayOfMonth.Items
                         ' Day of month is stored as an integer interval, while the combo holds
                         ' strings "1" to "31", so matching goes through iNull.
@@ -126,9 +126,9 @@ Public Class frmPositivePaySchedulerSettings
                         End If
                     Next
                     SetTimePickerTime(mSchedItem.ScheduledTime)
-                Case ScheduleIntervals.Week
+                Case ScheduleIntervals.EveryXWeek
                     nudInterval.Value = mSchedItem.Interval
-                Case ScheduleIntervals.WeeklyAt
+                Case ScheduleIntervals.WeeklyAtSpecificTime
                     ' The stored interval is the day index, from 0 = Sunday to 6 = Saturday,
                     ' matching the order of the designer items and the value saved from
                     ' SelectedIndex.
@@ -170,10 +170,10 @@ Public Class frmPositivePaySchedulerSettings
             Dim newSPIs As New ArrayList
             ' The whole parameter table is loaded, and rows are then picked by task type and by
             ' this item's ID as ParentID.
-            For Each dr As DataRow In mDS.Tables("IP").Select("TaskTypeID = " & xNullFunctions.iNull(Enums.TaskTypes.GeneratePositivePayOutput, 1, True) & " AND ParentID = " & xNullFunctions.iNull(mSchedItem.ItemID, 1, True))
+            For Each dr As DataRow In mDS.Tables("IP").Select("TaskTypeID = " & xNullFunctions.iNull(Enums.TaskTypes.EUCMP_Output, 1, True) & " AND ParentID = " & xNullFunctions.iNull(mSchedItem.ItemID, 1, True))
                 Dim spi As SchedulerItemParameter
                 Select Case CInt(xNullFunctions.iNull(dr("ParamType"), 0, True))
-                    Case SchedulerParamTypes.PositivePayBankID
+                    Case SchedulerParamTypes.BankID
                         Dim spiBanks As New SchedulerItemParameter(dr)
                         ' The bank ID from this row decides which bank is selected below. If there
                         ' is no BankID row, intBnk stays 0.
@@ -215,7 +215,7 @@ Public Class frmPositivePaySchedulerSettings
 
             For Each spi As SchedulerItemParameter In mSchedItem.Parameters
                 Select Case spi.ParamType
-                    Case SchedulerParamTypes.PositivePayClientID
+                    Case SchedulerParamTypes.ClientID
                         ' This only finds clients of the selected bank. A stored ClientID that the
                         ' bank no longer returns gets no checkbox, and Save will flag it as
                         ' deleted.
@@ -226,19 +226,19 @@ Public Class frmPositivePaySchedulerSettings
                             End If
                         Next
 
-                    Case SchedulerParamTypes.PositivePaySFTPHostName
+                    Case SchedulerParamTypes.ServerFolderPath
                         txtHostName.Text = xNullFunctions.sNull(spi.ParamValue, 0, True)
 
-                    Case SchedulerParamTypes.PositivePaySFTPUserName
+                    Case SchedulerParamTypes.ServerUserName
                         txtUsername.Text = xNullFunctions.sNull(spi.ParamValue, 0, True)
 
-                    Case SchedulerParamTypes.PositivePaySFTPPassword
+                    Case SchedulerParamTypes.ServerPassword
                         txtPassword.Text = xNullFunctions.sNull(spi.ParamValue, 0, True)
 
-                    Case SchedulerParamTypes.PositivePaySFTPPort
+                    Case SchedulerParamTypes.ServerPortNumber
                         txtPort.Text = xNullFunctions.sNull(spi.ParamValue, 0, True)
 
-                    Case SchedulerParamTypes.PositivePayEmailNotification
+                    Case SchedulerParamTypes.EmailAddress
                         ' Each loaded address is passed with its parameter so Save can tell
                         ' existing rows from new ones.
                         If Not ucEmail.AddExternal(spi.ParamValue, spi, ErMsg) Then
@@ -246,7 +246,7 @@ Public Class frmPositivePaySchedulerSettings
                             Exit Sub
                         End If
 
-                    Case SchedulerParamTypes.PositivePayOutputType
+                    Case SchedulerParamTypes.FileOutputType
                         ' Older rows may hold the output type as "True"/"False". These map to IDs
                         ' 1 and 0, which are the "SFTP over SSH" and "Server File Location"
                         ' entries.
@@ -276,10 +276,10 @@ Public Class frmPositivePaySchedulerSettings
                             End If
                         Next
 
-                    Case SchedulerParamTypes.PositivePayFileNameConvention
+                    Case SchedulerParamTypes.NamingConvention
                         txtNamingConvention.Text = xNullFunctions.sNull(spi.ParamValue, 0, True)
 
-                    Case SchedulerParamTypes.PositivePaySFTPDirectory
+                    Case SchedulerParamTypes.PositivePayValidationFileDirectory
                         txtValidationFileDirectory.Text = xNullFunctions.sNull(spi.ParamValue, 0, True)
                 End Select
             Next
@@ -357,22 +357,22 @@ Public Class frmPositivePaySchedulerSettings
 
         Dim intVal As Integer = 0
         Select Case mSchedItem.IntervalType
-            Case ScheduleIntervals.DailyAt
+            Case ScheduleIntervals.DailyAtSpecificTime
                 intVal = 0
-            Case ScheduleIntervals.Day
+            Case ScheduleIntervals.EveryXDay
                 intVal = nudInterval.Value
-            Case ScheduleIntervals.Hour
+            Case ScheduleIntervals.EveryXHour
                 intVal = nudInterval.Value
-            Case ScheduleIntervals.Minute
+            Case ScheduleIntervals.EveryXMin
                 intVal = nudInterval.Value
-            Case ScheduleIntervals.Month
+            Case ScheduleIntervals.EveryXMonth
                 intVal = nudInterval.Value
-            Case ScheduleIntervals.MonthlyAt
+            Case ScheduleIntervals.MonthlyAtSpecifiedTime
                 ' The "1" to "31" string is converted to an integer when it is assigned.
                 intVal = cmbDayOfMonth.SelectedItem
-            Case ScheduleIntervals.Week
+            Case ScheduleIntervals.EveryXWeek
                 intVal = nudInterval.Value
-            Case ScheduleIntervals.WeeklyAt
+            Case ScheduleIntervals.WeeklyAtSpecificTime
                 ' This saves the same 0 = Sunday index that LoadData restores.
                 intVal = cmbDayofWeek.SelectedIndex
         End Select
@@ -383,7 +383,7 @@ Public Class frmPositivePaySchedulerSettings
         mSchedItem.ItemName = "PositivePay Output"
         ' The value set here is overwritten by the Active checkbox just below.
         mSchedItem.ProcessThisTask = True
-        mSchedItem.TaskType = Enums.TaskTypes.GeneratePositivePayOutput
+        mSchedItem.TaskType = Enums.TaskTypes.EUCMP_Output
 
         ' The Active checkbox decides the final ProcessThisTask value.
         If chkActive.Checked Then
@@ -412,29 +412,29 @@ Public Class frmPositivePaySchedulerSettings
         ' here and revived in the client pass further down.
         For Each spi In mSchedItem.Parameters
             Select Case spi.ParamType
-                Case SchedulerParamTypes.PositivePayBankID
+                Case SchedulerParamTypes.BankID
                     bEntered = True
                     spi.ParamValue = CType(cmbBanks.SelectedItem, Bank).BankID
                     spi.IsDeleted = False
-                Case SchedulerParamTypes.PositivePayClientID
+                Case SchedulerParamTypes.ClientID
                     spi.IsDeleted = True
-                Case SchedulerParamTypes.PositivePaySFTPHostName
+                Case SchedulerParamTypes.ServerFolderPath
                     bEntered2 = True
                     spi.ParamValue = txtHostName.Text
                     spi.IsDeleted = False
-                Case SchedulerParamTypes.PositivePaySFTPPort
+                Case SchedulerParamTypes.ServerPortNumber
                     bEntered3 = True
                     spi.ParamValue = txtPort.Text
                     spi.IsDeleted = False
-                Case SchedulerParamTypes.PositivePaySFTPUserName
+                Case SchedulerParamTypes.ServerUserName
                     bEntered4 = True
                     spi.ParamValue = xNullFunctions.sNull(txtUsername.Text, 0, True)
                     spi.IsDeleted = False
-                Case SchedulerParamTypes.PositivePaySFTPPassword
+                Case SchedulerParamTypes.ServerPassword
                     bEntered5 = True
                     spi.ParamValue = xNullFunctions.sNull(txtPassword.Text.Trim, 0, True)
                     spi.IsDeleted = False
-                Case SchedulerParamTypes.PositivePayOutputType
+                Case SchedulerParamTypes.FileOutputType
                     bEntered6 = True
                     spi.ParamValue = xNullFunctions.iNull(CType(cmbOutputType.SelectedItem, ComboObj).ID, 0, True)
                     spi.IsDeleted = False
@@ -451,12 +451,12 @@ Public Class frmPositivePaySchedulerSettings
                         spi.IsDeleted = True
                     End If
 
-                Case SchedulerParamTypes.PositivePayFileNameConvention
+                Case SchedulerParamTypes.NamingConvention
                     bEntered8 = True
                     spi.ParamValue = xNullFunctions.sNull(txtNamingConvention.Text.Trim, 0, True)
                     spi.IsDeleted = False
 
-                Case SchedulerParamTypes.PositivePaySFTPDirectory
+                Case SchedulerParamTypes.PositivePayValidationFileDirectory
                     bEntered9 = True
                     spi.ParamValue = xNullFunctions.sNull(txtValidationFileDirectory.Text.Trim, 0, True)
                     spi.IsDeleted = False
@@ -466,54 +466,54 @@ Public Class frmPositivePaySchedulerSettings
         If Not bEntered Then
             spi = New SchedulerItemParameter
             spi.IsDeleted = False
-            spi.ParamType = SchedulerParamTypes.PositivePayBankID
+            spi.ParamType = SchedulerParamTypes.BankID
             spi.ParamValue = xNullFunctions.iNull(CType(cmbBanks.SelectedItem, Bank).BankID, 0, True)
-            spi.TaskTypeID = Enums.TaskTypes.GeneratePositivePayOutput
+            spi.TaskTypeID = Enums.TaskTypes.EUCMP_Output
             mSchedItem.Parameters.Add(spi)
         End If
 
         If Not bEntered2 Then
             spi = New SchedulerItemParameter
             spi.IsDeleted = False
-            spi.ParamType = SchedulerParamTypes.PositivePaySFTPHostName
+            spi.ParamType = SchedulerParamTypes.ServerFolderPath
             spi.ParamValue = xNullFunctions.sNull(txtHostName.Text, 0, True)
-            spi.TaskTypeID = Enums.TaskTypes.GeneratePositivePayOutput
+            spi.TaskTypeID = Enums.TaskTypes.EUCMP_Output
             mSchedItem.Parameters.Add(spi)
         End If
 
         If Not bEntered3 Then
             spi = New SchedulerItemParameter
             spi.IsDeleted = False
-            spi.ParamType = SchedulerParamTypes.PositivePaySFTPPort
+            spi.ParamType = SchedulerParamTypes.ServerPortNumber
             spi.ParamValue = xNullFunctions.sNull(txtPort.Text, 0, True)
-            spi.TaskTypeID = Enums.TaskTypes.GeneratePositivePayOutput
+            spi.TaskTypeID = Enums.TaskTypes.EUCMP_Output
             mSchedItem.Parameters.Add(spi)
         End If
 
         If Not bEntered4 Then
             spi = New SchedulerItemParameter
             spi.IsDeleted = False
-            spi.ParamType = SchedulerParamTypes.PositivePaySFTPUserName
+            spi.ParamType = SchedulerParamTypes.ServerUserName
             spi.ParamValue = xNullFunctions.sNull(txtUsername.Text, 0, True)
-            spi.TaskTypeID = Enums.TaskTypes.GeneratePositivePayOutput
+            spi.TaskTypeID = Enums.TaskTypes.EUCMP_Output
             mSchedItem.Parameters.Add(spi)
         End If
 
         If Not bEntered5 Then
             spi = New SchedulerItemParameter
             spi.IsDeleted = False
-            spi.ParamType = SchedulerParamTypes.PositivePaySFTPPassword
+            spi.ParamType = SchedulerParamTypes.ServerPassword
             spi.ParamValue = xNullFunctions.sNull(txtPassword.Text, 0, True)
-            spi.TaskTypeID = Enums.TaskTypes.GeneratePositivePayOutput
+            spi.TaskTypeID = Enums.TaskTypes.EUCMP_Output
             mSchedItem.Parameters.Add(spi)
         End If
 
         If Not bEntered6 Then
             spi = New SchedulerItemParameter
             spi.IsDeleted = False
-            spi.ParamType = SchedulerParamTypes.PositivePayOutputType
+            spi.ParamType = SchedulerParamTypes.FileOutputType
             spi.ParamValue = xNullFunctions.iNull(CType(cmbOutputType.SelectedItem, ComboObj).ID, 0, True)
-            spi.TaskTypeID = Enums.TaskTypes.GeneratePositivePayOutput
+            spi.TaskTypeID = Enums.TaskTypes.EUCMP_Output
             mSchedItem.Parameters.Add(spi)
         End If
 
@@ -524,25 +524,25 @@ Public Class frmPositivePaySchedulerSettings
             spi.IsDeleted = False
             spi.ParamType = SchedulerParamTypes.FTPEncryptionType
             spi.ParamValue = xNullFunctions.iNull(CType(cmbFTPEncryptionType.SelectedItem, ComboObj).ID, 0, True)
-            spi.TaskTypeID = Enums.TaskTypes.GeneratePositivePayOutput
+            spi.TaskTypeID = Enums.TaskTypes.EUCMP_Output
             mSchedItem.Parameters.Add(spi)
         End If
 
         If Not bEntered8 Then
             spi = New SchedulerItemParameter
             spi.IsDeleted = False
-            spi.ParamType = SchedulerParamTypes.PositivePayFileNameConvention
+            spi.ParamType = SchedulerParamTypes.NamingConvention
             spi.ParamValue = xNullFunctions.sNull(txtNamingConvention.Text.Trim, 0, True)
-            spi.TaskTypeID = Enums.TaskTypes.GeneratePositivePayOutput
+            spi.TaskTypeID = Enums.TaskTypes.EUCMP_Output
             mSchedItem.Parameters.Add(spi)
         End If
 
         If Not bEntered9 Then
             spi = New SchedulerItemParameter
             spi.IsDeleted = False
-            spi.ParamType = SchedulerParamTypes.PositivePaySFTPDirectory
+            spi.ParamType = SchedulerParamTypes.PositivePayValidationFileDirectory
             spi.ParamValue = xNullFunctions.sNull(txtValidationFileDirectory.Text.Trim, 0, True)
-            spi.TaskTypeID = Enums.TaskTypes.GeneratePositivePayOutput
+            spi.TaskTypeID = Enums.TaskTypes.EUCMP_Output
             mSchedItem.Parameters.Add(spi)
         End If
 
@@ -551,7 +551,7 @@ Public Class frmPositivePaySchedulerSettings
         For Each spi1 As SchedulerItemParameter In mSchedItem.Parameters
             'set all client IDs to deleted so that unchecked clients will be deleted
             'on the next checked check-in below, the clients will be added/readded
-            If spi1.ParamType = SchedulerParamTypes.PositivePayClientID Then
+            If spi1.ParamType = SchedulerParamTypes.ClientID Then
                 spi1.IsDeleted = True
             End If
         Next
@@ -562,7 +562,7 @@ Public Class frmPositivePaySchedulerSettings
             ' identity. Only clients that were never stored get a new parameter.
             Dim bClientExists As Boolean = False
             For Each spi1 As SchedulerItemParameter In mSchedItem.Parameters
-                If spi1.ParamType = SchedulerParamTypes.PositivePayClientID Then
+                If spi1.ParamType = SchedulerParamTypes.ClientID Then
                     If xNullFunctions.iNull(spi1.ParamValue, 0, True) = cbo.ID Then
                         spi1.ParamValue2 = xNullFunctions.iNull(cbo.Tag, 0, True) 'add bank prefix to hidden parameter
                         spi1.IsDeleted = False
@@ -574,10 +574,10 @@ Public Class frmPositivePaySchedulerSettings
 
             If Not bClientExists Then
                 spi = New SchedulerItemParameter
-                spi.ParamType = SchedulerParamTypes.PositivePayClientID
+                spi.ParamType = SchedulerParamTypes.ClientID
                 spi.ParamValue = cbo.ID
                 spi.ParamValue2 = xNullFunctions.iNull(cbo.Tag, 0, True) 'add bank prefix to hidden parameter
-                spi.TaskTypeID = Enums.TaskTypes.GeneratePositivePayOutput
+                spi.TaskTypeID = Enums.TaskTypes.EUCMP_Output
                 mSchedItem.Parameters.Add(spi)
             End If
         Next
@@ -585,7 +585,7 @@ Public Class frmPositivePaySchedulerSettings
         'Add emails
         For Each spi1 As SchedulerItemParameter In mSchedItem.Parameters
             'set they're deleted first (if checked will save new parameters elsewhere)
-            If spi1.ParamType = SchedulerParamTypes.PositivePayEmailNotification Then
+            If spi1.ParamType = SchedulerParamTypes.EmailAddress Then
                 spi1.IsDeleted = True
             End If
         Next
@@ -598,9 +598,9 @@ Public Class frmPositivePaySchedulerSettings
                 CType(dg.Tag, SchedulerItemParameter).ParamValue = xNullFunctions.sNull(ucEmail.GetCellValue(dg, eColumns.emailaddress), 0, True)
             Else
                 spi = New SchedulerItemParameter
-                spi.ParamType = SchedulerParamTypes.PositivePayEmailNotification
+                spi.ParamType = SchedulerParamTypes.EmailAddress
                 spi.ParamValue = xNullFunctions.sNull(ucEmail.GetCellValue(dg, eColumns.emailaddress), 0, True)
-                spi.TaskTypeID = Enums.TaskTypes.GeneratePositivePayOutput
+                spi.TaskTypeID = Enums.TaskTypes.EUCMP_Output
                 mSchedItem.Parameters.Add(spi)
             End If
         Next
@@ -635,7 +635,7 @@ Public Class frmPositivePaySchedulerSettings
         ' Only the output types listed here require a host or credentials. Any other type passes
         ' with just a bank, an interval type and a naming convention.
         Select Case CType(cmbOutputType.SelectedItem, ComboObj).ID
-            Case ScheduleItemOutputTypes.SFTP
+            Case ScheduleItemOutputTypes.FTPServer
                 If txtHostName.Text.Trim = "" Then
                     erMsg = "You must enter a FTP host name before proceeding."
                     Return False
@@ -648,7 +648,7 @@ Public Class frmPositivePaySchedulerSettings
                     erMsg = "You must enter a FTP password before proceeding."
                     Return False
                 End If
-            Case ScheduleItemOutputTypes.LocalFile
+            Case ScheduleItemOutputTypes.ServerFileLocation
                 If txtHostName.Text = "" Then
                     erMsg = "You must enter a server file location before proceeding."
                     Return False
@@ -686,34 +686,34 @@ Public Class frmPositivePaySchedulerSettings
         lblDayOfWeek.Visible = False
         lblInterval.Visible = False
         Select Case cbo.ID
-            Case ScheduleIntervals.DailyAt
+            Case ScheduleIntervals.DailyAtSpecificTime
                 lblTimeOfDay.Visible = True
                 pnlTimePicker.Visible = True
                 lblTimeOfDay.Location = lblLoc1.Location
                 ' The single-row layouts use the first anchor. The types that also need a time put
                 ' the time picker at lblSecondLoc.
                 pnlTimePicker.Location = New Point(cmbDayOfMonth.Left, lblLoc1.Bottom + 2)
-            Case ScheduleIntervals.Day
+            Case ScheduleIntervals.EveryXDay
                 nudInterval.Visible = True
                 lblInterval.Visible = True
                 lblInterval.Location = lblLoc1.Location
                 nudInterval.Location = New Point(cmbDayOfMonth.Left, lblLoc1.Bottom + 2)
-            Case ScheduleIntervals.Hour
+            Case ScheduleIntervals.EveryXHour
                 nudInterval.Visible = True
                 lblInterval.Visible = True
                 lblInterval.Location = lblLoc1.Location
                 nudInterval.Location = New Point(cmbDayOfMonth.Left, lblLoc1.Bottom + 2)
-            Case ScheduleIntervals.Minute
+            Case ScheduleIntervals.EveryXMin
                 nudInterval.Visible = True
                 lblInterval.Visible = True
                 lblInterval.Location = lblLoc1.Location
                 nudInterval.Location = New Point(cmbDayOfMonth.Left, lblLoc1.Bottom + 2)
-            Case ScheduleIntervals.Month
+            Case ScheduleIntervals.EveryXMonth
                 nudInterval.Visible = True
                 lblInterval.Visible = True
                 lblInterval.Location = lblLoc1.Location
                 nudInterval.Location = New Point(cmbDayOfMonth.Left, lblLoc1.Bottom + 2)
-            Case ScheduleIntervals.MonthlyAt
+            Case ScheduleIntervals.MonthlyAtSpecifiedTime
                 lblDayOfMonth.Visible = True
                 cmbDayOfMonth.Visible = True
                 lblDayOfMonth.Location = lblLoc1.Location
@@ -722,12 +722,12 @@ Public Class frmPositivePaySchedulerSettings
                 pnlTimePicker.Visible = True
                 lblTimeOfDay.Location = lblSecondLoc.Location
                 pnlTimePicker.Location = New Point(cmbDayOfMonth.Left, lblSecondLoc.Bottom + 2)
-            Case ScheduleIntervals.Week
+            Case ScheduleIntervals.EveryXWeek
                 nudInterval.Visible = True
                 lblInterval.Visible = True
                 lblInterval.Location = lblLoc1.Location
                 nudInterval.Location = New Point(cmbDayOfMonth.Left, lblLoc1.Bottom + 2)
-            Case ScheduleIntervals.WeeklyAt
+            Case ScheduleIntervals.WeeklyAtSpecificTime
                 lblDayOfWeek.Visible = True
                 cmbDayofWeek.Visible = True
                 lblDayOfWeek.Location = lblLoc1.Location
@@ -750,7 +750,7 @@ Public Class frmPositivePaySchedulerSettings
             Dim lstChk As New ArrayList
             For Each spi As SchedulerItemParameter In mSchedItem.Parameters
                 If Not spi.IsDeleted Then
-                    If spi.ParamType = SchedulerParamTypes.PositivePayClientID Then
+                    If spi.ParamType = SchedulerParamTypes.ClientID Then
                         lstChk.Add(xNullFunctions.iNull(spi.ParamValue, 0, True))
                     End If
                 End If
@@ -830,7 +830,7 @@ Public Class frmPositivePaySchedulerSettings
     ''' </summary>
     Private Sub rdoFileLocation_CheckedChanged(sender As Object, e As EventArgs) Handles cmbOutputType.SelectedIndexChanged
         Select Case CType(cmbOutputType.SelectedItem, ComboObj).ID
-            Case ScheduleItemOutputTypes.SFTP
+            Case ScheduleItemOutputTypes.FTPServer
                 lblEncryption.Visible = True
                 cmbFTPEncryptionType.Visible = True
                 lblFTPPassword.Visible = True
@@ -843,7 +843,7 @@ Public Class frmPositivePaySchedulerSettings
                 lblPort.Visible = True
                 txtPort.Visible = True
 
-            Case ScheduleItemOutputTypes.LocalFile
+            Case ScheduleItemOutputTypes.ServerFileLocation
                 lblEncryption.Visible = False
                 cmbFTPEncryptionType.Visible = False
                 lblFTPPassword.Visible = False
