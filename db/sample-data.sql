@@ -733,3 +733,6 @@ VALUES ('General liability', 14, 1, 'Cascade Mutual', 'GL-55012', '2025-07-01', 
 INSERT INTO IntegrationPartners (IntegrationPartnerID, CompanyName, BaseUrl, Visibility, AllowEditCredentials)
 VALUES (3, 'Task Agent', 'http://localhost/taskagent', 'Internal', true) ON CONFLICT (IntegrationPartnerID) DO NOTHING;
 DO $$ BEGIN PERFORM setval(pg_get_serial_sequence('IntegrationPartners', 'integrationpartnerid'), (SELECT max(IntegrationPartnerID) FROM IntegrationPartners)); END $$;
+-- Remit Funds to Rental Owners (frmRemitFundsForRentalOwners, by division): Harbor View Rentals stands at the top of the
+-- tree (ParentID 0), so it is in no division, as the remit form's clients with no division are told (DivisionID 0).
+UPDATE Clients SET DivisionID = 0 WHERE ClientID = 2 AND ParentID = 0;
