@@ -645,3 +645,27 @@ SELECT InvoiceID, '2026-02-01', 'February grounds maintenance', 1, 300, 300, 8, 
 -- ClientCloner's copy of a client makes it (the contacts query joins ClientDetails cd; the homeowner field codes'
 -- sources above name its cn the contact, u its home, ua its account).
 INSERT INTO ClientDetails (ClientID) SELECT c.ClientID FROM Clients c WHERE NOT EXISTS (SELECT 1 FROM ClientDetails d WHERE d.ClientID = c.ClientID);
+
+-- Payables (issue 32, points 1-8): beside GL-1002, an approved invoice of Harbor View Rentals ready to pay by check from
+-- its operating cash (account 10), with its line; loading again leaves one.
+INSERT INTO Invoices (ClientID, PayeeType, PayeeID, InvoiceNumber, InvoiceDate, DueDate, PostingDate, Amount, APGLAccountID, PaymentTypeID,
+                      PaymentGLAccountID, PaymentCCID, Received, ReceivedDate, APApproved, APApprovedDate, ReadyToPay, ReadyToPayDate, CreatedBy)
+SELECT 2, 14, 2, 'BSE-2002', '2026-01-22', '2026-02-21', '2026-01-22', 145, 13, 1, 10, 3, true, '2026-01-23', true, '2026-01-24', true, '2026-01-24', 1
+WHERE NOT EXISTS (SELECT 1 FROM Invoices WHERE InvoiceNumber = 'BSE-2002');
+INSERT INTO InvoiceLineItems (InvoiceID, PostingDate, Description, Quantity, UnitPrice, Amount, ExpenseGLAccountID, CostCenterID)
+SELECT i.InvoiceID, '2026-01-22', 'Replace garage light sensor', 1, 145, 145, 17, 3 FROM Invoices i
+WHERE i.InvoiceNumber = 'BSE-2002' AND NOT EXISTS (SELECT 1 FROM InvoiceLineItems li WHERE li.InvoiceID = i.InvoiceID);
+-- The default check layout check printing falls back on (LoadCheckSetting): check on top, both signature lines, the stub's
+-- invoice, description and amount columns; loading again leaves one.
+INSERT INTO CheckSettings (Name, IsDefault, Position, Dimensions, Logo, ClientName, Phone, UpperSigLine, LowerSigLine, UpperSig, LowerSig, Center,
+  MICRAmount, Memo, Address, ClientNameFontName, ClientNameFontStyle, ClientPhoneFontName, ClientPhoneFontStyle, ClientAddressFontName,
+  ClientAddressFontStyle, CheckNumberFontName, CheckNumberFontStyle, DateFontName, DateFontStyle, AddresseeFontName, AddresseeFontStyle,
+  AmountFontName, AmountFontStyle, AmountTextFontName, AmountTextFontStyle, MailingAddressFontName, MailingAddressFontStyle, MemoFontName,
+  MemoFontStyle, PayeeUpperCase, HeaderFontName, HeaderFontStyle, RowsFontName, RowsFontStyle, Headers, Rows, dy, UsePrePrintedCheckStock,
+  ReturnAddressLeft, ReturnAddressTop, AddresseeUpDown, AddresseeLeftRight, WrittenAmountUpDown, WrittenAmountLeftRight, VoidCheckAFter,
+  VoidCheckAfterText, ClientID)
+SELECT 'Standard Check', true, 0, 0, false, true, true, true, true, true, true, false, false, true, true, 'Arial', 1, 'Arial', 0, 'Arial', 0,
+  'Arial', 1, 'Arial', 0, 'Arial', 0, 'Arial', 1, 'Arial', 0, 'Arial', 0, 'Arial', 0, false, 'Arial', 1, 'Arial', 0,
+  'Invoice #:true|Invoice Date:true|Description:true|Amt Paid:true', 'Invoice #:true|Invoice Date:true|Description:true|Amt Paid:true',
+  0, false, 0, 0, 0, 0, 0, 0, false, '', 0
+WHERE NOT EXISTS (SELECT 1 FROM CheckSettings WHERE Name = 'Standard Check');

@@ -94,6 +94,7 @@ CREATE TABLE IF NOT EXISTS Employees (
   SupportSiteAdmin boolean DEFAULT false,
   SupportSiteUser boolean DEFAULT false,
   AuthCheckSigner boolean DEFAULT false,
+  Signature bytea,
   UseDefaultEmailClient boolean DEFAULT false,
   LastLoggedIn timestamp,
   CreatedBy integer,

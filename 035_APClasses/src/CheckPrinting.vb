@@ -139,7 +139,10 @@ Public Class CheckPrinting
                 pvtFont.AddMemoryFont(pbFont, btFont.Length)
 
                 Dim cFonts As Integer = 1
-                Dim nFonts As IntPtr = AddFontMemResourceEx(pbFont, btFont.Length, 0, cFonts)
+                Try ' GDI's own call: where gdi32 lacks it (Mono), the font stays in the private collection alone
+                    Dim nFonts As IntPtr = AddFontMemResourceEx(pbFont, btFont.Length, 0, cFonts)
+                Catch ex As TypeLoadException
+                End Try
 
                 Marshal.FreeHGlobal(pbFont)
             Next

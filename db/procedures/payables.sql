@@ -458,14 +458,14 @@ CREATE OR REPLACE FUNCTION LoadPaymentByID(PaymentID integer) RETURNS SETOF APPa
 LANGUAGE sql STABLE AS $$ SELECT * FROM ap_paymentrows($1, NULL) $$;
 
 -- frmPaymentViewer: "EXEC LoadAllPaymentsAP <AccountID>, <all dates>, <start>, <end>, <all clients>,
--- <ClientID>, <all accounts>, <show voids>, <UserID>" -> the payments in the range.
+-- <ClientID>, <all accounts>, <show voids>, <UserID>" -> the payments in the range (ClientID or AccountID 0: any).
 CREATE OR REPLACE FUNCTION LoadAllPaymentsAP(AccountID integer, AllDates integer, StartDate timestamp, EndDate timestamp, AllClients integer,
   ClientID integer, AllAccounts integer, ShowVoids integer, UserID integer) RETURNS SETOF APPaymentRow
 LANGUAGE sql STABLE AS $$
   SELECT * FROM ap_paymentrows(NULL, NULL) p
   WHERE (coalesce($2, 0) <> 0 OR p.PaymentDate BETWEEN $3 AND $4)
-    AND (coalesce($5, 0) <> 0 OR p.ClientID = $6)
-    AND (coalesce($7, 0) <> 0 OR p.PaymentGLAccountID = $1)
+    AND (coalesce($5, 0) <> 0 OR coalesce($6, 0) = 0 OR p.ClientID = $6)
+    AND (coalesce($7, 0) <> 0 OR coalesce($1, 0) = 0 OR p.PaymentGLAccountID = $1)
     AND (coalesce($8, 0) <> 0 OR NOT p.Voided)
   ORDER BY p.PaymentDate DESC, p.PaymentID DESC
 $$;
@@ -538,17 +538,22 @@ LANGUAGE sql STABLE AS $$ SELECT a.BankAccountNumber FROM Accounts a WHERE a.Acc
 CREATE OR REPLACE FUNCTION LoadBankFromAccountID(AccountID integer) RETURNS SETOF Banks
 LANGUAGE sql STABLE AS $$ SELECT b.* FROM Banks b JOIN Accounts a ON a.BankID = b.BankID WHERE a.AccountID = $1 $$;
 
--- Check printing, frmGLViewer: "EXEC LoadGLAccount <AccountID>" -> the account.
-CREATE OR REPLACE FUNCTION LoadGLAccount(AccountID integer) RETURNS SETOF Accounts
-LANGUAGE sql STABLE AS $$ SELECT a.* FROM Accounts a WHERE a.AccountID = $1 $$;
+-- Check printing, frmGLViewer: "EXEC LoadGLAccount <AccountID>" -> the account with its type and category names (Account(dr)).
+DROP FUNCTION IF EXISTS LoadGLAccount(integer);
+CREATE OR REPLACE VIEW APGLAccountRow AS
+  SELECT a.*, t.AccountType, c.CategoryName FROM Accounts a LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
+  LEFT JOIN AccountCategories c ON c.AcctCategoryID = a.AcctCategoryID;
+CREATE OR REPLACE FUNCTION LoadGLAccount(AccountID integer) RETURNS SETOF APGLAccountRow
+LANGUAGE sql STABLE AS $$ SELECT a.* FROM APGLAccountRow a WHERE a.AccountID = $1 $$;
 
 -- Check printing, frmReclassExpense: "EXEC GetAccountInfo <AccountID>, <0 number | 1 name>" -> that text.
 CREATE OR REPLACE FUNCTION GetAccountInfo(AccountID integer, Info integer) RETURNS TABLE (AccountInfo varchar)
 LANGUAGE sql STABLE AS $$ SELECT CASE WHEN coalesce($2, 0) = 0 THEN a.AccountNumber ELSE a.AccountName END FROM Accounts a WHERE a.AccountID = $1 $$;
 
 -- AccountPaymentCollection, 053: "EXEC GetAccountInfoWithBalance <ClientID>, <AccountID>" -> the account and its GL balance.
+DROP FUNCTION IF EXISTS GetAccountInfoWithBalance(integer, integer);
 CREATE OR REPLACE FUNCTION GetAccountInfoWithBalance(ClientID integer, AccountID integer) RETURNS TABLE (AccountID integer, AccountNumber varchar,
-  AccountName varchar, BankAccountNumber varchar, BankID integer, Balance numeric)
+  AccountName varchar, BankAccountNumber varchar, BankID integer, AccountBalance numeric)
 LANGUAGE sql STABLE AS $$
   SELECT a.AccountID, a.AccountNumber, a.AccountName, a.BankAccountNumber, a.BankID,
     coalesce((SELECT sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END) FROM GeneralLedger g WHERE g.AccountID = a.AccountID AND NOT g.IsDeleted), 0)
@@ -1029,7 +1034,10 @@ $$;
 -- frmInvoiceViewer: the invoices with the viewer's extra columns (status, creator, insurance hold, what remains to pay).
 DROP VIEW IF EXISTS APInvoiceViewerRow CASCADE;
 CREATE VIEW APInvoiceViewerRow AS
-  SELECT r.*, r.Amount AS InvoiceAmount, r.PaymentTypeID AS PaymentType, ''::text AS Status, ''::text AS StatusString, false AS Selected,
+  SELECT r.*, r.Amount AS InvoiceAmount, r.PaymentTypeID AS PaymentType, ''::text AS StatusString, false AS Selected, r.PaymentGLAccountID AS BankAccountID,
+    CASE WHEN r.Voided THEN 11 WHEN r.AmountPaid > r.Amount THEN 14 WHEN r.AmountPaid > 0 AND r.AmountPaid = r.Amount THEN 13 WHEN r.AmountPaid > 0 THEN 12
+         WHEN r.Rejected THEN 10 WHEN r.OnHold THEN 4 WHEN r.ReadyToPay THEN 9 WHEN r.BoardApproved THEN 8 WHEN r.MgrApproved THEN 7 WHEN r.APApproved THEN 6
+         WHEN r.APPosted THEN 5 WHEN r.Validated THEN 3 WHEN r.Received THEN 2 ELSE 1 END AS Status,
     trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')) AS CreatedByName,
     CASE WHEN r.BoardApproved THEN 1 ELSE 0 END AS BoardApproval, CASE WHEN r.MgrApproved THEN 1 ELSE 0 END AS MgrApproval,
     coalesce(v.InsuranceExempt, false) AS InsuranceExempt, vi.InsuranceID, vi.ExpirationDate, coalesce(vi.HoldPaymentsOnExpiration, false) AS HoldPaymentsOnExpiration,
@@ -1044,13 +1052,18 @@ CREATE VIEW APInvoiceViewerRow AS
                      WHERE r.PayeeType = 14 AND x.VendorID = r.PayeeID AND NOT x.IsDeleted ORDER BY x.ExpirationDate DESC LIMIT 1) vi ON true;
 
 -- frmInvoiceViewer: "EXEC LoadReadyToPayInvoicesByUser2 <type>, <id>, <filter>, <date>, <by type>, <types>, <UserID>[, <since days>]"
--- (type 1 with id: one association; else all; filter 15/16/17: awaiting AP, manager, board approval).
+-- (type 1 with id: one association; else all; filter: the viewer's InvoiceStatuses, 0 all unpaid, 9 ready to pay (also
+-- partly paid), 15/16/17 awaiting AP, manager, board approval, 18 all; invoices dated on or after the date).
 CREATE OR REPLACE FUNCTION LoadReadyToPayInvoicesByUser2(RefType integer, RefID integer, Filter integer, InvDate timestamp, FilterByType integer,
   FilterTypes text, UserID integer, SinceDays integer DEFAULT 0) RETURNS SETOF APInvoiceViewerRow
 LANGUAGE sql STABLE AS $$
   SELECT * FROM APInvoiceViewerRow r
-  WHERE NOT r.Voided AND (coalesce($2, 0) = 0 OR $1 <> 1 OR r.ClientID = $2)
-    AND (coalesce($3, 0) NOT IN (15, 16, 17) OR ($3 = 15 AND NOT r.APApproved) OR ($3 = 16 AND NOT r.MgrApproved) OR ($3 = 17 AND NOT r.BoardApproved))
+  WHERE (coalesce($2, 0) = 0 OR $1 <> 1 OR r.ClientID = $2) AND ($4 IS NULL OR r.InvoiceDate >= $4)
+    AND CASE coalesce($3, 0) WHEN 18 THEN true WHEN 0 THEN r.Status NOT IN (11, 13, 14)
+          WHEN 9 THEN r.ReadyToPay AND r.Status IN (9, 12)
+          WHEN 15 THEN r.Status NOT IN (4, 10, 11, 13, 14) AND NOT r.APApproved
+          WHEN 16 THEN r.Status NOT IN (4, 10, 11, 13, 14) AND NOT r.MgrApproved
+          WHEN 17 THEN r.Status NOT IN (4, 10, 11, 13, 14) AND NOT r.BoardApproved ELSE r.Status = $3 END
     AND (coalesce($8, 0) = 0 OR r.InvoiceDate >= LOCALTIMESTAMP - make_interval(days => $8))
   ORDER BY r.ClientName, r.DueDate, r.InvoiceID
 $$;
@@ -1072,10 +1085,11 @@ LANGUAGE sql STABLE AS $$
   FROM Invoices i WHERE i.InvoiceID = $1
 $$;
 
--- frmInvoiceViewer: "EXEC InvoiceIsOKToPay <InvoiceID>" -> true when it can not be paid (voided, on hold or already paid).
-CREATE OR REPLACE FUNCTION InvoiceIsOKToPay(InvoiceID integer) RETURNS TABLE (Invalid boolean)
+-- frmInvoiceViewer: "EXEC InvoiceIsOKToPay <InvoiceID>" -> true when it may be paid (not voided, on hold or already paid).
+DROP FUNCTION IF EXISTS InvoiceIsOKToPay(integer);
+CREATE OR REPLACE FUNCTION InvoiceIsOKToPay(InvoiceID integer) RETURNS TABLE (OKToPay boolean)
 LANGUAGE sql STABLE AS $$
-  SELECT i.Voided OR i.OnHold OR (SELECT s.PaymentStatus FROM GetInvoicePaymentStatus(i.InvoiceID) s) >= 2 FROM Invoices i WHERE i.InvoiceID = $1
+  SELECT NOT (i.Voided OR i.OnHold OR (SELECT s.PaymentStatus FROM GetInvoicePaymentStatus(i.InvoiceID) s) >= 2) FROM Invoices i WHERE i.InvoiceID = $1
 $$;
 
 -- frmInvoiceViewer, 040, 004, frmReconciliation...: "EXEC GetAccountBalance <ClientID>, <AccountID>" -> the GL balance.
@@ -1122,21 +1136,23 @@ CREATE OR REPLACE FUNCTION LoadInvoicePaymentGLAccountsAI(ClientID integer, Acti
   AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer)
 LANGUAGE sql STABLE AS $$ SELECT * FROM ap_glaccounts($1, 3) $$;
 
--- frmAPPaymentAccounts: "[LoadAllPaymentGLAccounts]" @DivParentID -> every association's bank accounts.
-CREATE OR REPLACE FUNCTION LoadAllPaymentGLAccounts(DivParentID integer) RETURNS TABLE (ClientID integer, ClientName varchar, AccountID integer,
-  AccountNumber varchar, AccountName varchar, DisplayName text)
+-- frmAPPaymentAccounts: "[LoadAllPaymentGLAccounts]" (no arguments) -> every association's bank accounts.
+DROP FUNCTION IF EXISTS LoadAllPaymentGLAccounts(integer);
+CREATE OR REPLACE FUNCTION LoadAllPaymentGLAccounts() RETURNS TABLE (ClientID integer, ClientName varchar, AccountID integer,
+  AccountNumber varchar, AccountName varchar, AccountDisplayName text)
 LANGUAGE sql STABLE AS $$
   SELECT c.ClientID, c.ClientName, a.AccountID, a.AccountNumber, a.AccountName, a.AccountNumber || ' - ' || a.AccountName
   FROM Accounts a JOIN Clients c ON c.ClientID = a.ClientID WHERE a.IsBankLink AND NOT a.IsDeleted ORDER BY c.ClientName, a.AccountNumber
 $$;
 
--- frmAPPaymentAccounts: "[LoadDefaultAPAccounts]" -> each association's default payment (last payment) account.
-CREATE OR REPLACE FUNCTION LoadDefaultAPAccounts() RETURNS TABLE (ClientID integer, ClientName varchar, AccountID integer)
-LANGUAGE sql STABLE AS $$ SELECT c.ClientID, c.ClientName, c.LastPaymentGLAccountID FROM Clients c ORDER BY c.ClientName $$;
+-- frmAPPaymentAccounts: "[LoadDefaultAPAccounts]" -> each association's default AP payment account (DefaultGLAccountID).
+DROP FUNCTION IF EXISTS LoadDefaultAPAccounts();
+CREATE OR REPLACE FUNCTION LoadDefaultAPAccounts() RETURNS TABLE (ClientID integer, ClientName varchar, DefaultGLAccountID integer)
+LANGUAGE sql STABLE AS $$ SELECT c.ClientID, c.ClientName, c.DefaultGLAccountID FROM Clients c ORDER BY c.ClientName $$;
 
 -- frmAPPaymentAccounts: "EXEC [SaveDefaultAPAccount] <ClientID>, <AccountID>".
 CREATE OR REPLACE FUNCTION SaveDefaultAPAccount(ClientID integer, AccountID integer) RETURNS void
-LANGUAGE sql AS $$ UPDATE Clients SET LastPaymentGLAccountID = coalesce($2, 0) WHERE Clients.ClientID = $1 $$;
+LANGUAGE sql AS $$ UPDATE Clients SET DefaultGLAccountID = coalesce($2, 0) WHERE Clients.ClientID = $1 $$;
 
 -- frmInvoiceEntry, Budgeting, Employee: "EXEC LoadAssignedCostCenters <ClientID>, <EmployeeID>" -> the cost
 -- centers the employee is assigned to there (all when the employee is not assigned by cost center).
@@ -1182,21 +1198,28 @@ LANGUAGE sql STABLE AS $$
   UNION ALL SELECT c.Email1 FROM Contacts c WHERE $2 NOT IN (10, 14) AND c.ContactID = $1 AND coalesce(c.Email1, '') <> ''
 $$;
 
--- Check printing: "EXEC GetSigners <ClientID>, <AccountID>, <amount>" -> who signs (the association's signers).
+-- Check printing: "EXEC GetSigners <ClientID>, <AccountID>, <amount>" -> who signs: the association's signers (ClientID -1:
+-- central disbursing's, employees); the second only when the account sets no threshold or the amount reaches it.
 CREATE OR REPLACE FUNCTION GetSigners(ClientID integer, AccountID integer, Amount numeric) RETURNS TABLE (FirstSignerID integer, FirstSignerType integer,
   SecondSignerID integer, SecondSignerType integer)
 LANGUAGE sql STABLE AS $$
-  SELECT s.FirstSignerID, 10, CASE WHEN a.ThresholdAmount > 0 AND $3 >= a.ThresholdAmount THEN s.SecondSignerID ELSE 0 END, 10
-  FROM CDSettings s LEFT JOIN Accounts a ON a.AccountID = $2 ORDER BY s.CDSettingID LIMIT 1
+  SELECT s.f, s.ft, CASE WHEN coalesce(a.ThresholdAmount, 0) > 0 AND $3 < a.ThresholdAmount THEN 0 ELSE s.s END, s.st
+  FROM (SELECT c.FirstSignerID AS f, c.FirstSignerType AS ft, c.SecondSignerID AS s, c.SecondSignerType AS st FROM Clients c WHERE c.ClientID = $1
+        UNION ALL (SELECT d.FirstSignerID, 0, d.SecondSignerID, 0 FROM CDSettings d WHERE $1 = -1 ORDER BY d.CDSettingID LIMIT 1)) s
+  LEFT JOIN Accounts a ON a.AccountID = $2
 $$;
 
--- Check printing, frmCentralDisbursingSettings: "[LoadSigners]" @ClientID -> the people who may sign (employees).
+-- Check printing, frmCentralDisbursingSettings: "[LoadSigners]" @ClientID -> the people who may sign: employees (SignerType 0)
+-- and the association's authorized signers among its contacts (SignerType 1).
 CREATE OR REPLACE FUNCTION LoadSigners(ClientID integer) RETURNS TABLE (SignerID integer, SignerType integer, Signer text, UnitNumber varchar,
   Address1 varchar, Address2 varchar, City varchar, State varchar, Zip varchar, Country varchar)
 LANGUAGE sql STABLE AS $$
-  SELECT e.EmployeeID, 10, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')), NULL::varchar, NULL::varchar, NULL::varchar,
+  SELECT * FROM (SELECT e.EmployeeID, 0, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')), NULL::varchar, NULL::varchar, NULL::varchar,
     NULL::varchar, NULL::varchar, NULL::varchar, NULL::varchar
-  FROM Employees e WHERE NOT e.IsDeleted ORDER BY e.LastName, e.FirstName
+  FROM Employees e WHERE NOT e.IsDeleted ORDER BY e.LastName, e.FirstName) e
+  UNION ALL
+  SELECT * FROM (SELECT cc.ClientContactID, 1, cc.Name::text, cc.UnitNumber, cc.Address1, cc.Address2, cc.City, cc.State, cc.ZipCode, cc.Country
+  FROM ClientContacts cc WHERE cc.ClientID = $1 AND coalesce(cc.AuthorizedSigner, false) AND NOT cc.IsDeleted ORDER BY cc.Name) c
 $$;
 
 -- Check printing: "EXEC CreatePaymentImage <void 0|1>, <PaymentID>, <page>" records the printed page.

@@ -1,0 +1,68 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+' Payables jobs of issue 32 through the program's own forms and classes, on the local database
+' (db/setup.sh sample), behind the edition check as the other tests of this project.
+Public Class Issue32PayablesTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+        Caliber.Globals.DT = mDB.Data
+        Common_Objects.Globals.DT = mDB.Data
+        Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
+        Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+        Caliber.Globals.gCore.LoadStubs()
+    End Sub
+
+    Private Function Fill(sql As String) As DataTable
+        Dim ds As New DataSet, er As String = ""
+        Assert.True(mDB.Data.SelectFill(sql, "T", ds, er), er)
+        Return ds.Tables("T")
+    End Function
+
+    ' A dialog the job opens is answered as a user does: the date picker and the print dialog with
+    ' their defaults, each message with OK.
+    Private Shared Sub Answer()
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToArray()
+            If TypeOf f Is SharedObjects.frmSelectDate Then
+                CType(f.GetType().GetField("_btnSave", Any).GetValue(f), Button).PerformClick()
+            Else
+                Dim ok = f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Visible AndAlso (b.Text = "OK" OrElse b.Text = "&OK"))
+                If ok IsNot Nothing Then ok.PerformClick()
+            End If
+        Next
+    End Sub
+
+    ' Pay invoices (frmInvoiceViewer, Pay Selected Invoices): the viewer's ready-to-pay list (GL-1002
+    ' and BSE-2002) gives records with their bank account; the paid BSE-1990 is refused, the ready
+    ' one passes; Make Payments saves a check for each, applied to its invoice.
+    <Fact>
+    Public Sub InvoiceViewer_PaysTheReadyInvoicesByCheck_AndRefusesAPaidOne()
+        Dim rows = Fill("EXEC LoadReadyToPayInvoicesByUser2 0, 0, 9, '1/1/1900', 0,'0000000',1")
+        Assert.Equal({"BSE-2002|10|9", "GL-1002|1|9"}, rows.Rows.Cast(Of DataRow)().Select(Function(r) r("InvoiceNumber") & "|" & r("BankAccountID") & "|" & r("Status")).ToArray())
+        Dim records As New ArrayList(rows.Rows.Cast(Of DataRow)().Select(Function(r) New Common_Objects.InvoiceViewerRecord(r, Nothing)).ToArray())
+        Sta.Run(Sub()
+                    Dim viewer As New Caliber.frmInvoiceViewer()
+                    Dim valid = Function(number As String) As Boolean
+                                    Dim row As New ControlsLib.DJDataGridViewRow With {.Tag = Fill("SELECT InvoiceID, InvoiceNumber FROM Invoices WHERE InvoiceNumber = '" & number & "'").Rows(0)}
+                                    Return CBool(GetType(Caliber.frmInvoiceViewer).GetMethod("IsValidated", Any).Invoke(viewer, {row}))
+                                End Function
+                    Assert.False(valid("BSE-1990"))
+                    Assert.True(valid("GL-1002"))
+                    Using f As New Caliber.frmInvoicePayments(records), answerer As New Timer With {.Interval = 300, .Enabled = True}
+                        AddHandler answerer.Tick, Sub() Answer()
+                        f.Show()
+                        GetType(Caliber.frmInvoicePayments).GetMethod("btnMakePayments_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
+                    End Using
+                End Sub)
+        Dim paid = Fill("SELECT i.InvoiceNumber, p.Amount, p.CheckNumber FROM AppliedPaymentsAP a JOIN Invoices i ON i.InvoiceID = a.InvoiceID " &
+                        "JOIN Payments p ON p.PaymentID = a.PaymentID WHERE i.InvoiceNumber IN ('GL-1002', 'BSE-2002') ORDER BY 1")
+        Assert.Equal({"BSE-2002|145|2002", "GL-1002|300|1001"}, paid.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & "|" & CDec(r(1)).ToString("0") & "|" & r(2)).ToArray())
+    End Sub
+End Class
