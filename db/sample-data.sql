@@ -669,3 +669,22 @@ SELECT 'Standard Check', true, 0, 0, false, true, true, true, true, true, true, 
   'Invoice #:true|Invoice Date:true|Description:true|Amt Paid:true', 'Invoice #:true|Invoice Date:true|Description:true|Amt Paid:true',
   0, false, 0, 0, 0, 0, 0, 0, false, '', 0
 WHERE NOT EXISTS (SELECT 1 FROM CheckSettings WHERE Name = 'Standard Check');
+-- The vendors' contacts and activity types (the XML export's VendorContact and VendorActivities), a note on Greenway
+-- Landscaping as SaveVendorNote writes it, and Bright Spark Electric's choice of e-mail for remittance advice (the mailing
+-- matrix of vendors, user type 2); loading again leaves one of each.
+INSERT INTO VendorContacts (VendorID, Name, Title, Phone, Email, IsPrimary)
+SELECT x.* FROM (VALUES (1, 'Lena Ortiz', 'Office Manager', '555-0401', 'lena@greenway.example.com', true),
+                        (2, 'Sam Patel', 'Owner', '555-0501', 'sam@brightspark.example.com', true)) x
+WHERE NOT EXISTS (SELECT 1 FROM VendorContacts c WHERE c.VendorID = x.column1 AND c.Name = x.column2);
+INSERT INTO VendorActivityTypes (ActivityType, CreatedBy)
+SELECT x.t, 1 FROM (VALUES ('Landscaping'), ('Electrical')) x (t) WHERE NOT EXISTS (SELECT 1 FROM VendorActivityTypes a WHERE a.ActivityType = x.t);
+INSERT INTO LinkVendorToActivityType (VendorID, ActivityTypeID)
+SELECT x.v, a.ActivityTypeID FROM (VALUES (1, 'Landscaping'), (2, 'Electrical')) x (v, t) JOIN VendorActivityTypes a ON a.ActivityType = x.t
+WHERE NOT EXISTS (SELECT 1 FROM LinkVendorToActivityType l WHERE l.VendorID = x.v AND l.ActivityTypeID = a.ActivityTypeID);
+INSERT INTO VendorNotes (VendorID, Note, NoteDate, InternalViewOnly, BoardMembersOK, AlertID, TaskID, CategoryID, AuthorID, IsJobRated, IsAdminRated,
+                         JobRating, AdminRating, GroupID, CreatedBy)
+SELECT 1, 'Spring clean-up quoted at 1,200', '2026-01-15', true, false, 0, 0, 0, 1, false, false, 0, 0, 0, 1
+WHERE NOT EXISTS (SELECT 1 FROM VendorNotes WHERE VendorID = 1 AND Note = 'Spring clean-up quoted at 1,200');
+INSERT INTO MailingMatrixSettings (MailingMatrixID, UserType, RefID, Mail, Email)
+SELECT i.MailingMatrixID, 2, 2, false, true FROM MailingMatrixItems i
+WHERE i.Correspondence = 'Remittance Advice' AND NOT EXISTS (SELECT 1 FROM MailingMatrixSettings s WHERE s.MailingMatrixID = i.MailingMatrixID AND s.UserType = 2 AND s.RefID = 2);

@@ -670,10 +670,25 @@ LANGUAGE sql STABLE AS $$ SELECT v.VendorID, v.CompanyName, v.VendorCode FROM Ve
 CREATE OR REPLACE FUNCTION LoadSearchData_Vendors() RETURNS SETOF APVendorRow
 LANGUAGE sql STABLE AS $$ SELECT * FROM APVendorRow v WHERE NOT v.IsDeleted ORDER BY v.CompanyName $$;
 
--- frmSelectVendors (XML export): "LoadVendorsForXML" <where text> -> the vendors (and, where the stand-in
--- hands over one result set, without their contacts table V1).
-CREATE OR REPLACE FUNCTION LoadVendorsForXML(WhereClause text) RETURNS SETOF APVendorRow
-LANGUAGE sql STABLE AS $$ SELECT * FROM APVendorRow v WHERE NOT v.IsDeleted ORDER BY v.CompanyName $$;
+-- frmSelectVendors (XML export): "LoadVendorsForXML" @wc (the form's filter on v: " AND (v.VendorID = 5 OR ...)" or "(1 = 1)")
+-- -> three result sets handed over as cursors: the vendors (V), their contacts (V1) and their activity types (V2).
+DROP FUNCTION IF EXISTS LoadVendorsForXML(text);
+CREATE OR REPLACE FUNCTION LoadVendorsForXML(WhereClause text) RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+DECLARE w text := 'WHERE NOT v.IsDeleted ' || CASE WHEN ltrim(coalesce($1, '')) ILIKE 'and%' THEN $1 WHEN coalesce($1, '') = '' THEN '' ELSE 'AND ' || $1 END;
+BEGIN
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadvendorsforxml_v') THEN EXECUTE 'CLOSE loadvendorsforxml_v'; END IF;
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadvendorsforxml_c') THEN EXECUTE 'CLOSE loadvendorsforxml_c'; END IF;
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadvendorsforxml_a') THEN EXECUTE 'CLOSE loadvendorsforxml_a'; END IF;
+  EXECUTE 'DECLARE loadvendorsforxml_v CURSOR WITH HOLD FOR SELECT v.* FROM APVendorRow v ' || w || ' ORDER BY v.CompanyName';
+  EXECUTE 'DECLARE loadvendorsforxml_c CURSOR WITH HOLD FOR SELECT c.* FROM VendorContacts c JOIN APVendorRow v ON v.VendorID = c.VendorID '
+    || w || ' AND NOT c.IsDeleted ORDER BY c.VendorID, c.VContactID';
+  EXECUTE 'DECLARE loadvendorsforxml_a CURSOR WITH HOLD FOR SELECT l.LinkID AS VendorTypeID, l.VendorID, l.ActivityTypeID, t.ActivityType '
+    || 'FROM LinkVendorToActivityType l JOIN VendorActivityTypes t ON t.ActivityTypeID = l.ActivityTypeID JOIN APVendorRow v ON v.VendorID = l.VendorID '
+    || w || ' ORDER BY l.VendorID, l.LinkID';
+  RETURN NEXT 'loadvendorsforxml_v';
+  RETURN NEXT 'loadvendorsforxml_c';
+  RETURN NEXT 'loadvendorsforxml_a';
+END $$;
 
 -- frmVendors, frmDXMain: "EXEC [CheckVendorUsage] <VendorID>" -> how many invoices and payments name the vendor.
 CREATE OR REPLACE FUNCTION CheckVendorUsage(VendorID integer) RETURNS TABLE (UsageCount integer)
@@ -746,17 +761,26 @@ LANGUAGE sql AS $$
   WITH u AS (UPDATE VendorActivityTypes t SET ActivityType = $1 WHERE t.ActivityTypeID = $3 RETURNING 1) SELECT count(*)::integer FROM u
 $$;
 
--- Vendor.LoadNotes, ucVendorInfo: "EXEC LoadVendorNotes <VendorID>" -> the vendor's notes (Notes of type VendorNote).
-CREATE OR REPLACE FUNCTION LoadVendorNotes(VendorID integer) RETURNS SETOF Notes
-LANGUAGE sql STABLE AS $$ SELECT n.* FROM Notes n WHERE n.RefType = 16 AND n.RefID = $1 AND NOT n.IsDeleted ORDER BY n.NoteID DESC $$;
+-- Vendor.LoadVendorNotes, ucVendorInfo: "EXEC LoadVendorNotes <VendorID>" -> the vendor's notes as SaveVendorNote writes them,
+-- with their author's and category's names (VendorNote(dr)).
+DROP FUNCTION IF EXISTS LoadVendorNotes(integer);
+DROP FUNCTION IF EXISTS LoadVendorNote(integer);
+CREATE OR REPLACE VIEW APVendorNoteRow AS
+  SELECT n.*, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')) AS Author, c.CategoryName AS Category
+  FROM VendorNotes n LEFT JOIN Employees e ON e.EmployeeID = n.AuthorID LEFT JOIN NoteCategories c ON c.CategoryID = n.CategoryID;
+CREATE OR REPLACE FUNCTION LoadVendorNotes(VendorID integer) RETURNS SETOF APVendorNoteRow
+LANGUAGE sql STABLE AS $$ SELECT n.* FROM APVendorNoteRow n WHERE n.VendorID = $1 AND NOT n.IsDeleted ORDER BY n.NoteDate DESC, n.VendorNoteID DESC $$;
 
 -- frmVendorNotes: "EXEC LoadVendorNote <NoteID>" -> the note.
-CREATE OR REPLACE FUNCTION LoadVendorNote(NoteID integer) RETURNS SETOF Notes
-LANGUAGE sql STABLE AS $$ SELECT n.* FROM Notes n WHERE n.NoteID = $1 $$;
+CREATE OR REPLACE FUNCTION LoadVendorNote(NoteID integer) RETURNS SETOF APVendorNoteRow
+LANGUAGE sql STABLE AS $$ SELECT n.* FROM APVendorNoteRow n WHERE n.VendorNoteID = $1 $$;
 
--- Vendor.LoadMailingMatrix: "EXEC LoadMailingMatrix <UserType>, <ID>" -> the mailing preferences (none kept: no rows).
-CREATE OR REPLACE FUNCTION LoadMailingMatrix(UserType integer, RefID integer) RETURNS TABLE (MailingType integer, Mail boolean, Email boolean)
-LANGUAGE sql STABLE AS $$ SELECT 0, false, false WHERE false $$;
+-- Vendor.LoadMailingMatrix: "EXEC LoadMailingMatrix <UserType>, <ID>" -> each kind of correspondence of that user type with
+-- the vendor's choice of mail and email, or the defaults where none is set (MailingMatrixSetting(dr)).
+DROP FUNCTION IF EXISTS LoadMailingMatrix(integer, integer);
+CREATE OR REPLACE FUNCTION LoadMailingMatrix(UserType integer, RefID integer) RETURNS TABLE (MailingMatrixID integer, Correspondence varchar, Mail boolean,
+  Email boolean, EnabledBitMask integer, DefaultBitMask integer, UserType integer, RefID integer, IsSet boolean)
+LANGUAGE sql STABLE AS $$ SELECT * FROM LoadMailingMatrixItems($2, $1) $$;
 
 -- Vendor.Load1099: "EXEC LoadVendor1099 <VendorID>" -> the vendor's 1099 adjustments.
 CREATE OR REPLACE FUNCTION LoadVendor1099(VendorID integer) RETURNS TABLE (ID integer, VendorID integer, ClientID integer, ClientName varchar,
@@ -1331,13 +1355,44 @@ LANGUAGE sql STABLE AS $$
   GROUP BY ua.UnitAccountID, ua.UnitID, ua.AccountNumber ORDER BY ua.AccountNumber
 $$;
 
--- frmSelectInvoicesOptions (vendor report): "LoadVendorPaymentAndInvoiceReport2" @PayeeType, @PayeeID, @Clients,
--- @DateRange, @OrderBy, @ShowLineItemDetail, @UserID -> the payee's invoices (the text filters are the caller's display options).
+-- frmSelectInvoicesOptions (vendor report): "LoadVendorPaymentAndInvoiceReport2" @PayeeType, @PayeeID, @Clients (" AND (c.ClientID = 1
+-- OR ..."), @DateRange (" AND p.PaymentDate BETWEEN ..."), @OrderBy (its sort expressions on c, p, a, cc, i), @ShowLineItemDetail, @UserID
+-- -> one row for each payment of each of the payee's invoices (VPI) and, with the detail, the invoices' lines (a second result set),
+-- handed over as cursors. The form's T-SQL sort expressions are read in PostgreSQL's words (coalesce, ||, ::text).
+DROP FUNCTION IF EXISTS LoadVendorPaymentAndInvoiceReport2(integer, integer, text, text, text, boolean, integer);
 CREATE OR REPLACE FUNCTION LoadVendorPaymentAndInvoiceReport2(PayeeType integer, PayeeID integer, Clients text, DateRange text, OrderBy text,
-  ShowLineItemDetail boolean, UserID integer) RETURNS SETOF APInvoiceRow
-LANGUAGE sql STABLE AS $$
-  SELECT r.* FROM ap_invoicerows(NULL) r WHERE r.PayeeType = $1 AND (coalesce($2, 0) = 0 OR r.PayeeID = $2) ORDER BY r.PayeeName, r.InvoiceDate
-$$;
+  ShowLineItemDetail boolean, UserID integer) RETURNS SETOF refcursor LANGUAGE plpgsql AS $f$
+DECLARE
+  q text := format($q$SELECT c.ClientID, c.ClientName, i.PayeeName, p.PaymentID, p.PaymentType, coalesce(a.AccountNumber || ' - ' || a.AccountName, '') AS PaymentGLAccount,
+      p.CheckNumber, x.Amount AS PaymentAmount, p.PaymentDate, p.PayeeAddress, coalesce(cc.CostCenterName, '') AS CostCenter, i.InvoiceID, i.InvoiceNumber,
+      i.Amount AS InvoiceAmount, i.PONumber, coalesce(ia.AccountNumber || ' - ' || ia.AccountName, '') AS InvoicePaymentGLAccount, i.InvoiceDate, i.DueDate,
+      i.ReadyToPayDate, i.AmountPaid, i.RemainingBalance
+    FROM (SELECT r.*, r.RemainingAmount AS RemainingBalance FROM ap_invoicerows(NULL) r) i JOIN Clients c ON c.ClientID = i.ClientID
+    JOIN (SELECT ap.InvoiceID, ap.PaymentID, sum(ap.Amount) AS Amount FROM AppliedPaymentsAP ap WHERE NOT ap.IsDeleted GROUP BY 1, 2) x ON x.InvoiceID = i.InvoiceID
+    JOIN Payments p ON p.PaymentID = x.PaymentID AND NOT p.Voided AND NOT p.IsDeleted
+    LEFT JOIN Accounts a ON a.AccountID = p.PaymentGLAccountID LEFT JOIN Accounts ia ON ia.AccountID = i.PaymentGLAccountID
+    LEFT JOIN CostCenters cc ON cc.CostCenterID = p.PaymentCCID
+    WHERE i.PayeeType = %s AND (%s = 0 OR i.PayeeID = %s) AND NOT i.Voided %s %s$q$,
+    coalesce($1, 0), coalesce($2, 0), coalesce($2, 0), coalesce($3, ''), coalesce($4, ''));
+  o text := regexp_replace(replace(regexp_replace(coalesce($5, ''), 'ISNULL\(', 'coalesce(', 'gi'), ' + ', ' || '),
+    'CONVERT\(nvarchar\(50\), ([a-z.]+)\)', '\1::text', 'gi');
+BEGIN
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'vendorpaymentreport_p') THEN EXECUTE 'CLOSE vendorpaymentreport_p'; END IF;
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'vendorpaymentreport_l') THEN EXECUTE 'CLOSE vendorpaymentreport_l'; END IF;
+  BEGIN
+    EXECUTE 'DECLARE vendorpaymentreport_p CURSOR WITH HOLD FOR ' || q || ' ORDER BY ' || CASE WHEN o <> '' THEN o || ', ' ELSE '' END || 'p.PaymentDate, p.PaymentID, i.InvoiceID';
+  EXCEPTION WHEN syntax_error OR undefined_function OR datatype_mismatch OR invalid_text_representation OR undefined_column THEN
+    EXECUTE 'DECLARE vendorpaymentreport_p CURSOR WITH HOLD FOR ' || q || ' ORDER BY p.PaymentDate, p.PaymentID, i.InvoiceID';
+  END;
+  RETURN NEXT 'vendorpaymentreport_p';
+  IF coalesce($6, false) THEN
+    EXECUTE $l$DECLARE vendorpaymentreport_l CURSOR WITH HOLD FOR SELECT l.LineItemID, l.InvoiceID, l.Amount, l.Description, l.PostingDate, l.VendorCredit,
+        coalesce(e.AccountNumber || ' - ' || e.AccountName, '') AS ExpenseAccount, coalesce(lc.CostCenterName, '') AS CostCenter
+      FROM InvoiceLineItems l LEFT JOIN Accounts e ON e.AccountID = l.ExpenseGLAccountID LEFT JOIN CostCenters lc ON lc.CostCenterID = l.CostCenterID
+      WHERE l.InvoiceID IN (SELECT v.InvoiceID FROM ($l$ || q || ') v) ORDER BY l.InvoiceID, l.LineItemID';
+    RETURN NEXT 'vendorpaymentreport_l';
+  END IF;
+END $f$;
 
 -- ===== Central disbursing =====
 

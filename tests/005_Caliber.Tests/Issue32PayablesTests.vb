@@ -65,4 +65,18 @@ Public Class Issue32PayablesTests
                         "JOIN Payments p ON p.PaymentID = a.PaymentID WHERE i.InvoiceNumber IN ('GL-1002', 'BSE-2002') ORDER BY 1")
         Assert.Equal({"BSE-2002|145|2002", "GL-1002|300|1001"}, paid.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & "|" & CDec(r(1)).ToString("0") & "|" & r(2)).ToArray())
     End Sub
+    ' Vendors (Vendor.LoadVendorNotes, LoadMailingMatrix): a note saved by its class is read back by the vendor
+    ' with its author; the vendor's mailing matrix lists its kind of correspondence with its own choice.
+    <Fact>
+    Public Sub Vendor_ReadsBackItsSavedNote_AndItsMailingChoices()
+        Dim cp As New CaliberData.ConnectionParameters(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, SharedObjects.Globals.gUsr)
+        Dim note As New CommonClasses.VendorNote(cp) With {.VendorID = 2, .NoteText = "Invoice terms net 30", .NoteDate = New Date(2026, 2, 1), .AuthorID = 1}
+        Dim er As String = ""
+        Assert.True(note.Save(er), er)
+        Dim v As New APClasses.Vendor(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1) With {.VendorID = 2}
+        v.LoadVendorNotes(er)
+        v.LoadMailingMatrix()
+        Assert.Equal({"Invoice terms net 30|Maria Lopez"}, v.Notes.Select(Function(n) n.NoteText & "|" & n.Author).ToArray())
+        Assert.Equal({"Remittance Advice|False|True"}, v.MailingMatrices.Cast(Of CommonClasses.MailingMatrixSetting)().Select(Function(m) m.Correspondence & "|" & m.Mail & "|" & m.Email).ToArray())
+    End Sub
 End Class
