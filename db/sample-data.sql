@@ -688,3 +688,5 @@ WHERE NOT EXISTS (SELECT 1 FROM VendorNotes WHERE VendorID = 1 AND Note = 'Sprin
 INSERT INTO MailingMatrixSettings (MailingMatrixID, UserType, RefID, Mail, Email)
 SELECT i.MailingMatrixID, 2, 2, false, true FROM MailingMatrixItems i
 WHERE i.Correspondence = 'Remittance Advice' AND NOT EXISTS (SELECT 1 FROM MailingMatrixSettings s WHERE s.MailingMatrixID = i.MailingMatrixID AND s.UserType = 2 AND s.RefID = 2);
+-- Positive pay: First Community Bank takes the program's own file layout (PPOutputType 4, CaliberDefault).
+UPDATE Banks SET PPOutputType = 4 WHERE Name = 'First Community Bank';

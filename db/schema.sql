@@ -1194,7 +1194,7 @@ CREATE TABLE IF NOT EXISTS TempFiles (
 
 CREATE TABLE IF NOT EXISTS PositivePayFiles (
   ID serial PRIMARY KEY,
-  BankID integer NOT NULL DEFAULT 0, RunDate timestamp, FileName varchar(255), FileBlob bytea,
+  BankID integer NOT NULL DEFAULT 0, RunDate timestamp, StartDate timestamp, FileName varchar(255), FileBlob bytea,
   RolledBack boolean NOT NULL DEFAULT false, CreatedBy integer, DateCreated timestamp DEFAULT LOCALTIMESTAMP,
   IsDeleted boolean NOT NULL DEFAULT false
 );
@@ -3626,23 +3626,6 @@ CREATE TABLE IF NOT EXISTS EmailAddresses (
   EmailID serial PRIMARY KEY,
   Email varchar(255),
   IsDeleted boolean NOT NULL DEFAULT false
-);
-
--- Positive pay files sent to a bank and the payments on each (PositivePayFileGeneration).
-CREATE TABLE IF NOT EXISTS PosPayFiles (
-  PosPayFileID serial PRIMARY KEY,
-  BankID integer,
-  RunDate timestamp,
-  StartDate timestamp,
-  CreatedBy integer,
-  DateCreated timestamp DEFAULT LOCALTIMESTAMP,
-  IsDeleted boolean NOT NULL DEFAULT false
-);
-
-CREATE TABLE IF NOT EXISTS PosPayItems (
-  PosPayItemID serial PRIMARY KEY,
-  PosPayFileID integer,
-  PaymentID integer
 );
 
 -- Layouts of positive pay files by output type, their columns and value replacements.

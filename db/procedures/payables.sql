@@ -1290,11 +1290,13 @@ LANGUAGE sql AS $$ INSERT INTO NoteCategories (NoteType, CategoryName) VALUES ($
 CREATE OR REPLACE FUNCTION GetNextEllelorAcctNum(VendorID integer) RETURNS TABLE (AcctNum integer)
 LANGUAGE sql STABLE AS $$ SELECT (count(*) + 1)::integer FROM VendorAssignments a WHERE a.VendorID = $1 $$;
 
--- frmPosPayBatches: "EXEC LoadPositivePayBatches" -> the positive pay batches (payments grouped by batch).
-CREATE OR REPLACE FUNCTION LoadPositivePayBatches() RETURNS TABLE (BatchID integer, PaymentCount integer, Amount numeric, FirstPaymentDate timestamp)
+-- frmPosPayBatches: "EXEC LoadPositivePayBatches" -> the positive pay files not rolled back: ID, bank, run and start dates, how many payments.
+DROP FUNCTION IF EXISTS LoadPositivePayBatches();
+CREATE OR REPLACE FUNCTION LoadPositivePayBatches() RETURNS TABLE (ID integer, BankID integer, BankName varchar, RunDate timestamp, StartDate timestamp,
+  FileName varchar, TransactionCount integer)
 LANGUAGE sql STABLE AS $$
-  SELECT p.PositivePayBatchID, count(*)::integer, sum(p.Amount), min(p.PaymentDate) FROM Payments p
-  WHERE p.PositivePayBatchID > 0 AND NOT p.IsDeleted GROUP BY p.PositivePayBatchID ORDER BY 1 DESC
+  SELECT f.ID, f.BankID, b.Name, f.RunDate, f.StartDate, f.FileName, (SELECT count(*)::integer FROM Payments p WHERE p.PositivePayBatchID = f.ID)
+  FROM PositivePayFiles f LEFT JOIN Banks b ON b.BankID = f.BankID WHERE NOT f.IsDeleted AND NOT f.RolledBack ORDER BY f.RunDate DESC, f.ID DESC
 $$;
 
 -- FrmManageInsuranceTypes: "[SaveInsuranceType]" @ID, @Name -> the type's ID; "RemoveInsuranceType" @DelID, @NewID

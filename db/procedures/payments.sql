@@ -785,27 +785,29 @@ LANGUAGE sql AS $$
          a.BankAccountNumber, b.BranchIdentifier
   FROM Payments p JOIN Accounts a ON a.AccountID = p.PaymentGLAccountID LEFT JOIN Banks b ON b.BankID = a.BankID
   WHERE a.BankID = p_bankid AND p.PaymentDate >= p_startdate AND NOT COALESCE(p.IsDeleted, false)
-    AND NOT EXISTS (SELECT 1 FROM PosPayItems i JOIN PosPayFiles f ON f.PosPayFileID = i.PosPayFileID AND NOT f.IsDeleted WHERE i.PaymentID = p.PaymentID)
+    AND p.PositivePayBatchID = 0
   ORDER BY p.PaymentDate, p.CheckNumber;
 $$;
 
--- Positive pay: a new file of a bank; output NewID.
-CREATE OR REPLACE FUNCTION CreatePosPayFile(p_bankid integer, p_rundate timestamp, p_startdate timestamp, p_userid integer)
+-- Positive pay: "[CreatePosPayFile]" @FileName, @BankID, @RunDate, @StartDate, @UserID -> NewID: a new file of a bank (PositivePayFiles,
+-- whose ID the payments written to it carry as PositivePayBatchID).
+DROP FUNCTION IF EXISTS CreatePosPayFile(integer, timestamp, timestamp, integer);
+CREATE OR REPLACE FUNCTION CreatePosPayFile(p_filename text, p_bankid integer, p_rundate timestamp, p_startdate timestamp, p_userid integer)
 RETURNS TABLE (NewID integer) LANGUAGE sql AS $$
-  INSERT INTO PosPayFiles (BankID, RunDate, StartDate, CreatedBy) VALUES (p_bankid, p_rundate, p_startdate, p_userid) RETURNING PosPayFileID;
+  INSERT INTO PositivePayFiles (FileName, BankID, RunDate, StartDate, CreatedBy) VALUES (p_filename, p_bankid, p_rundate, p_startdate, p_userid) RETURNING ID;
 $$;
 
--- Positive pay: a payment written to a file.
+-- Positive pay: "EXEC SavePosPayItem <PaymentID>, <file>": a payment written to a file.
 CREATE OR REPLACE FUNCTION SavePosPayItem(p_paymentid integer, p_pospayfileid integer)
 RETURNS void LANGUAGE sql AS $$
-  INSERT INTO PosPayItems (PosPayFileID, PaymentID) VALUES (p_pospayfileid, p_paymentid);
+  UPDATE Payments SET PositivePayBatchID = p_pospayfileid WHERE PaymentID = p_paymentid;
 $$;
 
--- Positive pay / frmPosPayBatches: a file rolled back, its payments free for the next file.
+-- Positive pay / frmPosPayBatches: "[ClearPositivePayFile]" @PosPayFileID, @UserID: a file rolled back, its payments free for the next file.
 CREATE OR REPLACE FUNCTION ClearPositivePayFile(p_pospayfileid integer, p_userid integer)
 RETURNS void LANGUAGE sql AS $$
-  DELETE FROM PosPayItems WHERE PosPayFileID = p_pospayfileid;
-  UPDATE PosPayFiles SET IsDeleted = true WHERE PosPayFileID = p_pospayfileid;
+  UPDATE Payments SET PositivePayBatchID = 0 WHERE PositivePayBatchID = p_pospayfileid;
+  UPDATE PositivePayFiles SET RolledBack = true WHERE ID = p_pospayfileid;
 $$;
 
 CREATE OR REPLACE FUNCTION GetPositivePayFileConfigByOutputType(p_outputtype integer)

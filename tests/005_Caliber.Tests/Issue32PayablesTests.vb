@@ -79,4 +79,22 @@ Public Class Issue32PayablesTests
         Assert.Equal({"Invoice terms net 30|Maria Lopez"}, v.Notes.Select(Function(n) n.NoteText & "|" & n.Author).ToArray())
         Assert.Equal({"Remittance Advice|False|True"}, v.MailingMatrices.Cast(Of CommonClasses.MailingMatrixSetting)().Select(Function(m) m.Correspondence & "|" & m.Mail & "|" & m.Email).ToArray())
     End Sub
+    ' Positive pay (AP > Create Positive Pay File, then View Past Positive Pay Operations): the bank that takes files
+    ' is offered, a file of its unsent check is built and listed with its count, and clearing it frees the check again.
+    <Fact>
+    Public Sub PositivePayFile_IsBuiltForTheBank_ListedAndCleared()
+        Dim banks = Fill("EXEC [LoadBanksForPP]")
+        Assert.Equal({"First Community Bank|4"}, banks.Rows.Cast(Of DataRow)().Select(Function(r) r("Name") & "|" & r("PPOutputType")).ToArray())
+        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "h4-pospay-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        Dim pp As New BelteLin.PositivePayFileGeneration(1, New Date(2025, 1, 1), 4, folder)
+        Dim er As String = ""
+        Assert.True(pp.BuildFile(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, er), er)
+        Assert.Contains("2001", IO.File.ReadAllText(pp.GetWrittenFileName))
+        Dim listed = Fill("EXEC LoadPositivePayBatches")
+        Assert.Equal({"First Community Bank|1"}, listed.Rows.Cast(Of DataRow)().Select(Function(r) r("BankName") & "|" & r("TransactionCount")).ToArray())
+        Assert.True(pp.RollBackPPFile(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, er), er)
+        Assert.Empty(Fill("EXEC LoadPositivePayBatches").Rows)
+        Assert.Equal(1, Fill("EXEC LoadPaymentsForPositivePayOutput 1, '1/1/2025'").Rows.Count)
+    End Sub
 End Class
