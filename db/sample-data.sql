@@ -736,3 +736,47 @@ DO $$ BEGIN PERFORM setval(pg_get_serial_sequence('IntegrationPartners', 'integr
 -- Remit Funds to Rental Owners (frmRemitFundsForRentalOwners, by division): Harbor View Rentals stands at the top of the
 -- tree (ParentID 0), so it is in no division, as the remit form's clients with no division are told (DivisionID 0).
 UPDATE Clients SET DivisionID = 0 WHERE ClientID = 2 AND ParentID = 0;
+-- Payables (issue 32, points 1-8): beside GL-1002, an approved invoice of Harbor View Rentals ready to pay by check from
+-- its operating cash (account 10), with its line; loading again leaves one.
+INSERT INTO Invoices (ClientID, PayeeType, PayeeID, InvoiceNumber, InvoiceDate, DueDate, PostingDate, Amount, APGLAccountID, PaymentTypeID,
+                      PaymentGLAccountID, PaymentCCID, Received, ReceivedDate, APApproved, APApprovedDate, ReadyToPay, ReadyToPayDate, CreatedBy)
+SELECT 2, 14, 2, 'BSE-2002', '2026-01-22', '2026-02-21', '2026-01-22', 145, 13, 1, 10, 3, true, '2026-01-23', true, '2026-01-24', true, '2026-01-24', 1
+WHERE NOT EXISTS (SELECT 1 FROM Invoices WHERE InvoiceNumber = 'BSE-2002');
+INSERT INTO InvoiceLineItems (InvoiceID, PostingDate, Description, Quantity, UnitPrice, Amount, ExpenseGLAccountID, CostCenterID)
+SELECT i.InvoiceID, '2026-01-22', 'Replace garage light sensor', 1, 145, 145, 17, 3 FROM Invoices i
+WHERE i.InvoiceNumber = 'BSE-2002' AND NOT EXISTS (SELECT 1 FROM InvoiceLineItems li WHERE li.InvoiceID = i.InvoiceID);
+-- The default check layout check printing falls back on (LoadCheckSetting): check on top, both signature lines, the stub's
+-- invoice, description and amount columns; loading again leaves one.
+INSERT INTO CheckSettings (Name, IsDefault, Position, Dimensions, Logo, ClientName, Phone, UpperSigLine, LowerSigLine, UpperSig, LowerSig, Center,
+  MICRAmount, Memo, Address, ClientNameFontName, ClientNameFontStyle, ClientPhoneFontName, ClientPhoneFontStyle, ClientAddressFontName,
+  ClientAddressFontStyle, CheckNumberFontName, CheckNumberFontStyle, DateFontName, DateFontStyle, AddresseeFontName, AddresseeFontStyle,
+  AmountFontName, AmountFontStyle, AmountTextFontName, AmountTextFontStyle, MailingAddressFontName, MailingAddressFontStyle, MemoFontName,
+  MemoFontStyle, PayeeUpperCase, HeaderFontName, HeaderFontStyle, RowsFontName, RowsFontStyle, Headers, Rows, dy, UsePrePrintedCheckStock,
+  ReturnAddressLeft, ReturnAddressTop, AddresseeUpDown, AddresseeLeftRight, WrittenAmountUpDown, WrittenAmountLeftRight, VoidCheckAFter,
+  VoidCheckAfterText, ClientID)
+SELECT 'Standard Check', true, 0, 0, false, true, true, true, true, true, true, false, false, true, true, 'Arial', 1, 'Arial', 0, 'Arial', 0,
+  'Arial', 1, 'Arial', 0, 'Arial', 0, 'Arial', 1, 'Arial', 0, 'Arial', 0, 'Arial', 0, false, 'Arial', 1, 'Arial', 0,
+  'Invoice #:true|Invoice Date:true|Description:true|Amt Paid:true', 'Invoice #:true|Invoice Date:true|Description:true|Amt Paid:true',
+  0, false, 0, 0, 0, 0, 0, 0, false, '', 0
+WHERE NOT EXISTS (SELECT 1 FROM CheckSettings WHERE Name = 'Standard Check');
+-- The vendors' contacts and activity types (the XML export's VendorContact and VendorActivities), a note on Greenway
+-- Landscaping as SaveVendorNote writes it, and Bright Spark Electric's choice of e-mail for remittance advice (the mailing
+-- matrix of vendors, user type 2); loading again leaves one of each.
+INSERT INTO VendorContacts (VendorID, Name, Title, Phone, Email, IsPrimary)
+SELECT x.* FROM (VALUES (1, 'Lena Ortiz', 'Office Manager', '555-0401', 'lena@greenway.example.com', true),
+                        (2, 'Sam Patel', 'Owner', '555-0501', 'sam@brightspark.example.com', true)) x
+WHERE NOT EXISTS (SELECT 1 FROM VendorContacts c WHERE c.VendorID = x.column1 AND c.Name = x.column2);
+INSERT INTO VendorActivityTypes (ActivityType, CreatedBy)
+SELECT x.t, 1 FROM (VALUES ('Landscaping'), ('Electrical')) x (t) WHERE NOT EXISTS (SELECT 1 FROM VendorActivityTypes a WHERE a.ActivityType = x.t);
+INSERT INTO LinkVendorToActivityType (VendorID, ActivityTypeID)
+SELECT x.v, a.ActivityTypeID FROM (VALUES (1, 'Landscaping'), (2, 'Electrical')) x (v, t) JOIN VendorActivityTypes a ON a.ActivityType = x.t
+WHERE NOT EXISTS (SELECT 1 FROM LinkVendorToActivityType l WHERE l.VendorID = x.v AND l.ActivityTypeID = a.ActivityTypeID);
+INSERT INTO VendorNotes (VendorID, Note, NoteDate, InternalViewOnly, BoardMembersOK, AlertID, TaskID, CategoryID, AuthorID, IsJobRated, IsAdminRated,
+                         JobRating, AdminRating, GroupID, CreatedBy)
+SELECT 1, 'Spring clean-up quoted at 1,200', '2026-01-15', true, false, 0, 0, 0, 1, false, false, 0, 0, 0, 1
+WHERE NOT EXISTS (SELECT 1 FROM VendorNotes WHERE VendorID = 1 AND Note = 'Spring clean-up quoted at 1,200');
+INSERT INTO MailingMatrixSettings (MailingMatrixID, UserType, RefID, Mail, Email)
+SELECT i.MailingMatrixID, 2, 2, false, true FROM MailingMatrixItems i
+WHERE i.Correspondence = 'Remittance Advice' AND NOT EXISTS (SELECT 1 FROM MailingMatrixSettings s WHERE s.MailingMatrixID = i.MailingMatrixID AND s.UserType = 2 AND s.RefID = 2);
+-- Positive pay: First Community Bank takes the program's own file layout (PPOutputType 4, CaliberDefault).
+UPDATE Banks SET PPOutputType = 4 WHERE Name = 'First Community Bank';
