@@ -645,3 +645,17 @@ SELECT InvoiceID, '2026-02-01', 'February grounds maintenance', 1, 300, 300, 8, 
 -- ClientCloner's copy of a client makes it (the contacts query joins ClientDetails cd; the homeowner field codes'
 -- sources above name its cn the contact, u its home, ua its account).
 INSERT INTO ClientDetails (ClientID) SELECT c.ClientID FROM Clients c WHERE NOT EXISTS (SELECT 1 FROM ClientDetails d WHERE d.ClientID = c.ClientID);
+
+-- Batch viewer and batch numbers (issue 32, ledger 9-10): the kinds of batches the program opens (the batch types its
+-- GetNextBatchID calls send), and the January batches of the sample book with their transactions: Willow Creek's and
+-- Harbor View's billing and Willow Creek's payments. Loading it again first empties the tables it fills.
+TRUNCATE BatchTypes, Batch RESTART IDENTITY;
+INSERT INTO BatchTypes (BatchTypeID, BatchType) VALUES (1, 'Import'), (2, 'Delinquency'), (3, 'Invoice Payments'), (4, 'ACH Batch Post'),
+  (5, 'Billing'), (6, 'Interest'), (7, 'Deposits'), (8, 'Rental Owner Transfers'), (12, 'Corporate Accounting Billing');
+ALTER SEQUENCE batchtypes_batchtypeid_seq RESTART WITH 13;
+INSERT INTO Batch (BatchTypeID, ClientID, BatchDate, BatchDescription, SupportingText, CreatedBy) VALUES
+  (5, 1, '2026-01-01 09:00', 'Billing', '', 1), (5, 2, '2026-01-01 09:30', 'Billing', '', 1), (7, 1, '2026-01-15 10:00', 'Deposits', '', 1);
+UPDATE ARTransactions SET BatchID = 1 WHERE ClientID = 1 AND Description = 'Quarterly Assessment' AND PostingDate = '2026-01-01';
+UPDATE ARTransactions SET BatchID = 2 WHERE ClientID = 2 AND Description = 'Monthly Owner Dues' AND PostingDate = '2026-01-01';
+UPDATE ARTransactions SET BatchID = 3 WHERE ClientID = 1 AND Description = 'Payment' AND PostingDate IN ('2026-01-10', '2026-01-15');
+UPDATE BillingRuns SET BatchID = ClientID WHERE RunDate = '2026-01-01';

@@ -5006,7 +5006,8 @@ CREATE TABLE IF NOT EXISTS Batch (
   BatchDate timestamp DEFAULT LOCALTIMESTAMP,
   BatchDescription varchar(255),
   SupportingText text,
-  ReportHTML text
+  ReportHTML text,
+  CreatedBy integer
 );
 
 -- Time tracking entries (TT_SaveTimeEntry / TT_DeleteTimeEntry write them; TT_GetTimeEntries reads them).
@@ -5488,15 +5489,6 @@ CREATE TABLE IF NOT EXISTS DefaultImportDefinitions (
   ImportTypeID integer,
   DefinitionName varchar(255),
   DefinitionBlob bytea,
-  CreatedBy integer
-);
-
-CREATE TABLE IF NOT EXISTS Batches (
-  BatchID serial PRIMARY KEY,
-  BatchTypeID integer,
-  Description text,
-  BatchDate timestamp,
-  SupportingText text,
   CreatedBy integer
 );
 

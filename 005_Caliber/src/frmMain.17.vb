@@ -56,7 +56,7 @@ Partial Public Class frmMain
           MsgBox(vE, MsgBoxStyle.Exclamation, gBrandName)
           Exit Sub
         End If
-        vSQL = "EXEC GetOutgoingACHClientItemsPerBank " & xNullFunctions.iNull(vBank.BankID) & "," & xNullFunctions.dNull(vStartDate)
+        vSQL = "EXEC GetOutgoingACHClientItemsPerBank " & xNullFunctions.iNull(vBank.BankID) & "," & xNullFunctions.dNull(vStartDate, 1)
         If Not DT.SelectFill(vSQL, "Items", mds, vE) Then
           MsgBox(vE, MsgBoxStyle.Exclamation, gBrandName)
           Exit Sub

@@ -44,11 +44,11 @@ Public Module Globals
             End If
 
             strSQL = "EXEC GetNextBatchID " & _
-                       iNull(btID, , True) & ", " & _
-                       sNull(desc, , True) & ", " & _
-                       dNull(bDate, , True) & ", " & _
-                       sNull(supText, , True) & ", " & _
-                       iNull(uid, , True)
+                       iNull(btID, 1, True) & ", " & _
+                       sNull(desc, 1, True) & ", " & _
+                       dNull(bDate, 1, True) & ", " & _
+                       sNull(supText, 1, True) & ", " & _
+                       iNull(uid, 1, True)
 
             If Not localDT.SelectScalarInteger(strSQL, NewBatchID, erMsg) Then
                 Return False

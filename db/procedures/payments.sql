@@ -1529,10 +1529,11 @@ BEGIN
   RETURN QUERY SELECT id;
 END $$;
 
--- Batches: a new batch number of a batch type (deposit entry, delinquency, rental owner transfers...).
+-- Batches: a new batch number of a batch type (deposit entry, delinquency, rental owner transfers...), in the
+-- table the batch viewer reads.
 CREATE OR REPLACE FUNCTION GetNextBatchID(p_batchtypeid integer, p_description text, p_batchdate timestamp, p_supportingtext text, p_userid integer)
 RETURNS TABLE (BatchID integer) LANGUAGE sql AS $$
-  INSERT INTO Batches (BatchTypeID, Description, BatchDate, SupportingText, CreatedBy) VALUES (p_batchtypeid, p_description, p_batchdate, p_supportingtext, p_userid)
+  INSERT INTO Batch (BatchTypeID, BatchDescription, BatchDate, SupportingText, CreatedBy) VALUES (p_batchtypeid, p_description, p_batchdate, p_supportingtext, p_userid)
   RETURNING BatchID;
 $$;
 

@@ -9,7 +9,7 @@
 //   LEN( -> length(; SET XACT_ABORT/NOCOUNT ON|OFF -> dropped; @@IDENTITY and SCOPE_IDENTITY() -> lastval(); CONVERT(type, x[, style]) ->
 //   CAST(x AS type) (a date style to text through to_char); SELECT [DISTINCT] TOP n ... -> SELECT ... LIMIT n;
 //   EXEC name a, @p = b -> SELECT * FROM name(a, p => b), also a text that starts with a bare (or bracketed)
-//   procedure name. A procedure that the database does not hold fails the call as SQL Server does
+//   procedure name (an argument that is a time alone, '12:00:00 AM', as the time of 1900-01-01). A procedure that the database does not hold fails the call as SQL Server does
 //   (OleDbException "Could not find stored procedure 'Name'.").
 using System;
 using System.Collections.Generic;
@@ -304,6 +304,12 @@ namespace System.Data.OleDb
             }
         }
 
+        /// <summary>An argument that is a time alone ('12:00:00 AM', an unset date as the program writes it) is
+        /// read as SQL Server reads it for a date: that time of 1 January 1900.</summary>
+        private static string TimeAlone(string arg) =>
+            System.Text.RegularExpressions.Regex.IsMatch(arg, @"^'\d{1,2}:\d{2}(:\d{2}(\.\d+)?)?\s*([AP]M)?'$", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+                ? "'1900-01-01 " + arg.Substring(1) : arg;
+
         /// <summary>EXEC [@r =] name args -> SELECT * FROM name(args), also for a text that starts with a procedure's name.</summary>
         private static void Execs(List<Tok> t, Func<string, bool> procedureExists)
         {
@@ -353,9 +359,9 @@ namespace System.Data.OleDb
                     int f = Next(sig, 0), eq = Next(sig, f + 1);
                     if (f >= sig.Count) continue;
                     if (sig[f].Kind == K.Var && eq < sig.Count && sig[eq].IsSym("="))
-                        parts.Add(sig[f].Text.TrimStart('@').ToLowerInvariant() + " => " + string.Concat(sig.Skip(eq + 1).Select(y => y.Text)).Trim());
+                        parts.Add(sig[f].Text.TrimStart('@').ToLowerInvariant() + " => " + TimeAlone(string.Concat(sig.Skip(eq + 1).Select(y => y.Text)).Trim()));
                     else
-                        parts.Add(string.Concat(sig.Select(y => y.Text)).Trim());
+                        parts.Add(TimeAlone(string.Concat(sig.Select(y => y.Text)).Trim()));
                 }
                 string call = "SELECT * FROM " + name + "(" + string.Join(", ", parts) + ")";
                 // The next statement may follow without ';' in T-SQL, not in PostgreSQL.
