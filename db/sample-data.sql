@@ -647,11 +647,11 @@ SELECT InvoiceID, '2026-02-01', 'February grounds maintenance', 1, 300, 300, 8, 
 INSERT INTO ClientDetails (ClientID) SELECT c.ClientID FROM Clients c WHERE NOT EXISTS (SELECT 1 FROM ClientDetails d WHERE d.ClientID = c.ClientID);
 
 -- Batch viewer and batch numbers (issue 32, ledger 9-10): the kinds of batches the program opens (the batch types its
--- GetNextBatchID calls send), and the January batches of the sample book with their transactions: Willow Creek's and
+-- GetNextBatchID calls send, under the names the batch viewer knows), and the January batches of the sample book with their transactions: Willow Creek's and
 -- Harbor View's billing and Willow Creek's payments. Loading it again first empties the tables it fills.
 TRUNCATE BatchTypes, Batch RESTART IDENTITY;
-INSERT INTO BatchTypes (BatchTypeID, BatchType) VALUES (1, 'Import'), (2, 'Delinquency'), (3, 'Invoice Payments'), (4, 'ACH Batch Post'),
-  (5, 'Billing'), (6, 'Interest'), (7, 'Deposits'), (8, 'Rental Owner Transfers'), (12, 'Corporate Accounting Billing');
+INSERT INTO BatchTypes (BatchTypeID, BatchType) VALUES (1, 'Lockbox'), (2, 'Delinquency'), (3, 'Invoice Payments'), (4, 'ACH'), (5, 'Billing'),
+  (6, 'Interest'), (7, 'Deposit Entry'), (8, 'Rental Owner Rents Transfer Batch'), (12, 'Corporate Accounting');
 ALTER SEQUENCE batchtypes_batchtypeid_seq RESTART WITH 13;
 INSERT INTO Batch (BatchTypeID, ClientID, BatchDate, BatchDescription, SupportingText, CreatedBy) VALUES
   (5, 1, '2026-01-01 09:00', 'Billing', '', 1), (5, 2, '2026-01-01 09:30', 'Billing', '', 1), (7, 1, '2026-01-15 10:00', 'Deposits', '', 1);
