@@ -2696,7 +2696,8 @@ CREATE TABLE IF NOT EXISTS BudgetItems (
   Month integer NOT NULL,
   Amount numeric(19,4) NOT NULL DEFAULT 0,
   IsDeleted boolean NOT NULL DEFAULT false,
-  AccountID integer NOT NULL DEFAULT 0
+  AccountID integer NOT NULL DEFAULT 0,
+  CreatedBy integer
 );
 
 -- E-mail addresses of contacts and other objects (EmailAddress: SaveEmail, LoadEmails).

@@ -712,12 +712,15 @@ BEGIN
   END IF;
 END $$;
 
--- Budget: "savebudget" (@NewID out) adds or changes a row of Budgets.
+-- Budget: "savebudget" (@NewID out) adds or changes a row of Budgets. Budget.Save then writes all its lines and
+-- amounts anew, so a changed budget's earlier lines and amounts are flagged deleted.
 CREATE OR REPLACE FUNCTION savebudget(p_budgetid integer, p_year integer, p_clientid integer, p_name varchar, p_note text, p_approved boolean, p_locked boolean, p_employeeid integer, OUT NewID integer)
 LANGUAGE plpgsql AS $$
 BEGIN
   IF coalesce(p_budgetid, 0) > 0 THEN
     UPDATE Budgets SET Year = p_year, ClientID = p_clientid, Name = p_name, Note = p_note, Approved = p_approved, Locked = p_locked WHERE BudgetID = p_budgetid;
+    UPDATE BudgetLines SET IsDeleted = true WHERE BudgetID = p_budgetid;
+    UPDATE BudgetItems SET IsDeleted = true WHERE BudgetID = p_budgetid;
     NewID := p_budgetid;
   ELSE
     INSERT INTO Budgets (Year, ClientID, Name, Note, Approved, Locked)
