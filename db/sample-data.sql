@@ -646,7 +646,7 @@ SELECT InvoiceID, '2026-02-01', 'February grounds maintenance', 1, 300, 300, 8, 
 -- sources above name its cn the contact, u its home, ua its account).
 INSERT INTO ClientDetails (ClientID) SELECT c.ClientID FROM Clients c WHERE NOT EXISTS (SELECT 1 FROM ClientDetails d WHERE d.ClientID = c.ClientID);
 
--- Batch viewer and batch numbers (issue 32, ledger 9-10): the kinds of batches the program opens (the batch types its
+-- Ledger jobs of issue 32 (9-13). Batch viewer and batch numbers: the kinds of batches the program opens (the batch types its
 -- GetNextBatchID calls send, under the names the batch viewer knows), and the January batches of the sample book with their transactions: Willow Creek's and
 -- Harbor View's billing and Willow Creek's payments. Loading it again first empties the tables it fills.
 TRUNCATE BatchTypes, Batch RESTART IDENTITY;
@@ -659,3 +659,46 @@ UPDATE ARTransactions SET BatchID = 1 WHERE ClientID = 1 AND Description = 'Quar
 UPDATE ARTransactions SET BatchID = 2 WHERE ClientID = 2 AND Description = 'Monthly Owner Dues' AND PostingDate = '2026-01-01';
 UPDATE ARTransactions SET BatchID = 3 WHERE ClientID = 1 AND Description = 'Payment' AND PostingDate IN ('2026-01-10', '2026-01-15');
 UPDATE BillingRuns SET BatchID = ClientID WHERE RunDate = '2026-01-01';
+-- Corporate accounting: the management company's own books as the corporate accounting client (MainModule 5, the
+-- module LoadCorporateClient looks for), corporate accounting turned on, its accounts, cost center and posting codes, a
+-- corporate transaction account (IsCorpAcctTA) linked to both associations and used by the management fee billing
+-- record, and January's management fees charged to the associations (UnitAccountID: minus the association's ClientID),
+-- posted in a corporate accounting batch, with Willow Creek's payment.
+UPDATE MgmtCoSettings SET AllowCompanyMgmt = true, AllowCorporateAccountingCharges = true;
+INSERT INTO Clients (ClientName, LegalName, ClientCode, FYStartMonth, DivisionID, MainModule, ManagerID, CostCenters, EIN,
+                     BillingAddress1, BillingCity, BillingState, BillingZip) VALUES
+  ('Lakeside Corporate', 'Lakeside Property Management LLC', 'LPM', 1, 1, 5, 1, true, '93-1000009', '100 Harbor Way', 'Springfield', 'OR', '97477');
+INSERT INTO Accounts (ClientID, AccountNumber, AccountName, AccountTypeID, DisplayOrder, IsBankLink, BankID, BankAccountNumber, Reserve, CheckNumberSeries, StartingCheckNumber)
+SELECT c.ClientID, v.Num, v.Name, v.TypeID, v.Ord, v.Bank > 0, v.Bank, v.BankNum, false, 0, v.FirstCheck
+FROM Clients c, (VALUES ('1000', 'Operating Cash', 1, 1, 1, '4400990001', 3001), ('1200', 'Client Receivables', 1, 2, 0, NULL, 1),
+                        ('4000', 'Management Fee Income', 4, 3, 0, NULL, 1)) v (Num, Name, TypeID, Ord, Bank, BankNum, FirstCheck)
+WHERE c.ClientCode = 'LPM';
+INSERT INTO CostCenters (ClientID, CostCenterName, CostCenterNumber, Description) SELECT ClientID, 'Corporate', 1, 'Company operations' FROM Clients WHERE ClientCode = 'LPM';
+INSERT INTO PostingCodes (ClientID, PostingCode, LineItemDescription, DescriptionOfUse, Type, DebitGLAcctID, CreditGLAcctID, CostCenterID, Precedence, ApplicationPrecedence)
+SELECT c.ClientID, v.Code, v.Line, v.Use, v.Type, d.AccountID, k.AccountID, cc.CostCenterID, v.Prec, v.Prec
+FROM Clients c JOIN CostCenters cc ON cc.ClientID = c.ClientID,
+  (VALUES ('MGMT', 'Management Fee', 'Monthly management fee of an association', 0, '1200', '4000', 1), ('PMT', 'Payment', 'Payment of an association', 1, '1000', '1200', 0)) v (Code, Line, Use, Type, Debit, Credit, Prec)
+  JOIN Accounts d ON d.AccountNumber = v.Debit JOIN Accounts k ON k.AccountNumber = v.Credit
+WHERE c.ClientCode = 'LPM' AND d.ClientID = c.ClientID AND k.ClientID = c.ClientID;
+INSERT INTO TransactionAccounts (TAcctName, Description, SystemTAcctID, IsCorpAcctTA) VALUES ('Management Fees', 'Management company charges', 'MGMTFEE', true);
+INSERT INTO LinkClientToTransactionAccount (ClientID, TAcctID, IsDefault, IsDeleted)
+SELECT c.ClientID, t.TAcctID, c.ClientCode = 'LPM', false FROM Clients c, TransactionAccounts t WHERE c.ClientCode IN ('WCH', 'HVR', 'LPM') AND t.SystemTAcctID = 'MGMTFEE';
+UPDATE MCBBillingRecords r SET PostingCodeID = p.PostingCodeID, TAcctID = t.TAcctID, CostCenterID = p.CostCenterID
+FROM PostingCodes p JOIN Clients c ON c.ClientID = p.ClientID AND c.ClientCode = 'LPM', TransactionAccounts t
+WHERE r.Name = 'Management fees' AND p.PostingCode = 'MGMT' AND t.SystemTAcctID = 'MGMTFEE';
+INSERT INTO Batch (BatchTypeID, ClientID, BatchDate, BatchDescription, SupportingText, CreatedBy)
+SELECT 12, ClientID, '2026-01-01 08:00', 'Corporate Accounting Billing', '', 1 FROM Clients WHERE ClientCode = 'LPM';
+INSERT INTO ARTransactions (ClientID, UnitAccountID, TAcctID, PostingCodeID, PostingDate, Amount, Description, GLTransactionID,
+                            PaymentType, RefNumber, CCID, DebitAccountID, CreditAccountID, BatchID, CreatedBy)
+SELECT c.ClientID, -a.ClientID, t.TAcctID, p.PostingCodeID, v.PostingDate::timestamp, v.Amount, v.Description, v.GL, p.Type, v.Ref, p.CostCenterID,
+       p.DebitGLAcctID, p.CreditGLAcctID, CASE WHEN p.Type = 0 THEN (SELECT max(BatchID) FROM Batch WHERE BatchTypeID = 12) ELSE 0 END, 1
+FROM (VALUES ('WCH', 'MGMT', '2026-01-01', 1250, 'January management fee', 1101, NULL), ('HVR', 'MGMT', '2026-01-01', 900, 'January management fee', 1102, NULL),
+             ('WCH', 'PMT', '2026-01-20', -1250, 'Payment', 1103, '5012')) v (Code, PC, PostingDate, Amount, Description, GL, Ref)
+  JOIN Clients a ON a.ClientCode = v.Code JOIN Clients c ON c.ClientCode = 'LPM' JOIN PostingCodes p ON p.ClientID = c.ClientID AND p.PostingCode = v.PC
+  JOIN TransactionAccounts t ON t.SystemTAcctID = 'MGMTFEE'
+ORDER BY v.GL;
+INSERT INTO GeneralLedger (ClientID, TransactionID, AccountID, PostingDate, Source, Debit, Amount, CostCenterID, Description, CreatedBy)
+SELECT a.ClientID, a.GLTransactionID, s.AccountID, a.PostingDate, 0, s.Debit, abs(a.Amount), a.CCID, k.ClientName || ' ' || a.Description, 1
+FROM ARTransactions a JOIN Clients k ON k.ClientID = -a.UnitAccountID
+CROSS JOIN LATERAL (VALUES (a.DebitAccountID, true), (a.CreditAccountID, false)) s (AccountID, Debit)
+WHERE a.GLTransactionID BETWEEN 1101 AND 1103 ORDER BY a.ARTransactionID, s.Debit DESC;
