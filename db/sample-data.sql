@@ -661,9 +661,9 @@ UPDATE ARTransactions SET BatchID = 3 WHERE ClientID = 1 AND Description = 'Paym
 UPDATE BillingRuns SET BatchID = ClientID WHERE RunDate = '2026-01-01';
 -- Corporate accounting: the management company's own books as the corporate accounting client (MainModule 5, the
 -- module LoadCorporateClient looks for), corporate accounting turned on, its accounts, cost center and posting codes, a
--- corporate transaction account (IsCorpAcctTA) linked to both associations and used by the management fee billing
--- record, and January's management fees charged to the associations (UnitAccountID: minus the association's ClientID),
--- posted in a corporate accounting batch, with Willow Creek's payment.
+-- corporate transaction account (IsCorpAcctTA) linked to Harbor View Rentals and used by the management fee billing
+-- record, and the management fees of January and February charged to Harbor View (UnitAccountID: minus the association's
+-- ClientID), posted in a corporate accounting batch, with its payment of January's fee applied to it.
 UPDATE MgmtCoSettings SET AllowCompanyMgmt = true, AllowCorporateAccountingCharges = true;
 INSERT INTO Clients (ClientName, LegalName, ClientCode, FYStartMonth, DivisionID, MainModule, ManagerID, CostCenters, EIN,
                      BillingAddress1, BillingCity, BillingState, BillingZip) VALUES
@@ -682,7 +682,7 @@ FROM Clients c JOIN CostCenters cc ON cc.ClientID = c.ClientID,
 WHERE c.ClientCode = 'LPM' AND d.ClientID = c.ClientID AND k.ClientID = c.ClientID;
 INSERT INTO TransactionAccounts (TAcctName, Description, SystemTAcctID, IsCorpAcctTA) VALUES ('Management Fees', 'Management company charges', 'MGMTFEE', true);
 INSERT INTO LinkClientToTransactionAccount (ClientID, TAcctID, IsDefault, IsDeleted)
-SELECT c.ClientID, t.TAcctID, c.ClientCode = 'LPM', false FROM Clients c, TransactionAccounts t WHERE c.ClientCode IN ('WCH', 'HVR', 'LPM') AND t.SystemTAcctID = 'MGMTFEE';
+SELECT c.ClientID, t.TAcctID, c.ClientCode = 'LPM', false FROM Clients c, TransactionAccounts t WHERE c.ClientCode IN ('HVR', 'LPM') AND t.SystemTAcctID = 'MGMTFEE';
 UPDATE MCBBillingRecords r SET PostingCodeID = p.PostingCodeID, TAcctID = t.TAcctID, CostCenterID = p.CostCenterID
 FROM PostingCodes p JOIN Clients c ON c.ClientID = p.ClientID AND c.ClientCode = 'LPM', TransactionAccounts t
 WHERE r.Name = 'Management fees' AND p.PostingCode = 'MGMT' AND t.SystemTAcctID = 'MGMTFEE';
@@ -692,8 +692,8 @@ INSERT INTO ARTransactions (ClientID, UnitAccountID, TAcctID, PostingCodeID, Pos
                             PaymentType, RefNumber, CCID, DebitAccountID, CreditAccountID, BatchID, CreatedBy)
 SELECT c.ClientID, -a.ClientID, t.TAcctID, p.PostingCodeID, v.PostingDate::timestamp, v.Amount, v.Description, v.GL, p.Type, v.Ref, p.CostCenterID,
        p.DebitGLAcctID, p.CreditGLAcctID, CASE WHEN p.Type = 0 THEN (SELECT max(BatchID) FROM Batch WHERE BatchTypeID = 12) ELSE 0 END, 1
-FROM (VALUES ('WCH', 'MGMT', '2026-01-01', 1250, 'January management fee', 1101, NULL), ('HVR', 'MGMT', '2026-01-01', 900, 'January management fee', 1102, NULL),
-             ('WCH', 'PMT', '2026-01-20', -1250, 'Payment', 1103, '5012')) v (Code, PC, PostingDate, Amount, Description, GL, Ref)
+FROM (VALUES ('HVR', 'MGMT', '2026-01-01', 900, 'January management fee', 1101, NULL), ('HVR', 'MGMT', '2026-02-01', 900, 'February management fee', 1102, NULL),
+             ('HVR', 'PMT', '2026-01-20', -900, 'Payment', 1103, '5012')) v (Code, PC, PostingDate, Amount, Description, GL, Ref)
   JOIN Clients a ON a.ClientCode = v.Code JOIN Clients c ON c.ClientCode = 'LPM' JOIN PostingCodes p ON p.ClientID = c.ClientID AND p.PostingCode = v.PC
   JOIN TransactionAccounts t ON t.SystemTAcctID = 'MGMTFEE'
 ORDER BY v.GL;
@@ -702,3 +702,5 @@ SELECT a.ClientID, a.GLTransactionID, s.AccountID, a.PostingDate, 0, s.Debit, ab
 FROM ARTransactions a JOIN Clients k ON k.ClientID = -a.UnitAccountID
 CROSS JOIN LATERAL (VALUES (a.DebitAccountID, true), (a.CreditAccountID, false)) s (AccountID, Debit)
 WHERE a.GLTransactionID BETWEEN 1101 AND 1103 ORDER BY a.ARTransactionID, s.Debit DESC;
+INSERT INTO AppliedPayments (ARTransChargeID, ARTransPaymentID, Amount, PostingDate)
+SELECT c.ARTransactionID, p.ARTransactionID, 900, p.PostingDate FROM ARTransactions c JOIN ARTransactions p ON p.GLTransactionID = 1103 WHERE c.GLTransactionID = 1101;

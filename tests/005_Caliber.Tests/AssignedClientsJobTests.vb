@@ -28,7 +28,7 @@ Public Class AssignedClientsJobTests
                             GetType(Caliber.frmRecurringGLEntries).GetMethod("LoadLists", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
                             Dim list = CType(GetType(Caliber.frmRecurringGLEntries).GetField("_clstClients", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), DevExpress.XtraEditors.CheckedListBoxControl)
                             Dim names = Enumerable.Range(0, list.Items.Count).Select(Function(i) CType(list.Items(i).Value, Object).Text.ToString()).ToArray()
-                            Assert.Equal({"Harbor View Rentals", "Willow Creek HOA"}, names)
+                            Assert.Equal({"Harbor View Rentals", "Lakeside Corporate", "Willow Creek HOA"}, names)
                         End Using
                     End Sub)
         Finally

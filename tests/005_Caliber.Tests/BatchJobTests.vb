@@ -35,7 +35,7 @@ Public Class BatchJobTests
                         f.LoadForm()
                         Dim grid = CType(GetType(Caliber.frmBVHierarchy).GetField("_gcMain", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), DevExpress.XtraGrid.GridControl)
                         Dim batches = CType(grid.DataSource, List(Of Caliber.Batch))
-                        Assert.Equal({"Deposit Entry", "Billing", "Billing"}, batches.Where(Function(b) b.BatchDate < #2/1/2026#).Select(Function(b) b.BatchType).ToArray())
+                        Assert.Equal({"Deposit Entry", "Billing", "Billing", "Corporate Accounting"}, batches.Where(Function(b) b.BatchDate < #2/1/2026#).Select(Function(b) b.BatchType).ToArray())
                     End Using
                 End Sub)
     End Sub
