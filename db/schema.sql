@@ -2717,7 +2717,8 @@ CREATE TABLE IF NOT EXISTS BudgetItems (
   Month integer NOT NULL,
   Amount numeric(19,4) NOT NULL DEFAULT 0,
   IsDeleted boolean NOT NULL DEFAULT false,
-  AccountID integer NOT NULL DEFAULT 0
+  AccountID integer NOT NULL DEFAULT 0,
+  CreatedBy integer
 );
 
 -- E-mail addresses of contacts and other objects (EmailAddress: SaveEmail, LoadEmails).
@@ -5010,7 +5011,8 @@ CREATE TABLE IF NOT EXISTS Batch (
   BatchDate timestamp DEFAULT LOCALTIMESTAMP,
   BatchDescription varchar(255),
   SupportingText text,
-  ReportHTML text
+  ReportHTML text,
+  CreatedBy integer
 );
 
 -- Time tracking entries (TT_SaveTimeEntry / TT_DeleteTimeEntry write them; TT_GetTimeEntries reads them).
@@ -5492,15 +5494,6 @@ CREATE TABLE IF NOT EXISTS DefaultImportDefinitions (
   ImportTypeID integer,
   DefinitionName varchar(255),
   DefinitionBlob bytea,
-  CreatedBy integer
-);
-
-CREATE TABLE IF NOT EXISTS Batches (
-  BatchID serial PRIMARY KEY,
-  BatchTypeID integer,
-  Description text,
-  BatchDate timestamp,
-  SupportingText text,
   CreatedBy integer
 );
 
