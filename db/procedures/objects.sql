@@ -70,20 +70,29 @@ LANGUAGE sql AS $$
   UPDATE Clients SET StatementLayoutID = $1 WHERE ClientID = $2
 $$;
 
--- Client.Save (PropertyMaxx): "EXEC GenerateAccountNumbers <ClientID>, 0, 0, 1, 0, 0, 23, <UserID>" gives
--- each of the client's accounts without a number one: the client code (or ID), the unit number
--- and the account ID, joined by '-' when the client uses a delimiter; the client is marked AccountNumbersRun.
-CREATE OR REPLACE FUNCTION GenerateAccountNumbers(p_ClientID integer, p_GroupID integer, p_UnitID integer, p_OnlyEmpty integer,
-  p_Option1 integer, p_Option2 integer, p_MaxLength integer, p_UserID integer) RETURNS void
-LANGUAGE sql AS $$
-  UPDATE UnitAccounts ua SET AccountNumber = left(
+-- Client.Save (PropertyMaxx) "EXEC GenerateAccountNumbers <ClientID>, 0, 0, 1, 0, 0, 23, <UserID>", frmAccountNumberGenerator and
+-- frmUnitList (<ClientID>, 0, <CleanUpTypes>, <allow rerun 0/1>, <do not overwrite 0/1>, 0, '<source>', <UserID>) gives each of the
+-- client's accounts a number: the client code (or ID), the account ID, joined by '-' when the client uses a delimiter; the old
+-- number moves to PriorAccountNumber (cleanup 1) or AccountNumber2 (2); with "do not overwrite" only accounts without a number
+-- get one. The client is marked AccountNumbersRun. Returns 1 (nothing done) when it was run before and no rerun is allowed, else 0.
+DROP FUNCTION IF EXISTS GenerateAccountNumbers(integer, integer, integer, integer, integer, integer, integer, integer);
+CREATE OR REPLACE FUNCTION GenerateAccountNumbers(p_ClientID integer, p_GroupID integer, p_CleanUpType integer, p_AllowRerun integer,
+  p_DoNotOverwrite integer, p_Unused integer, p_Source anycompatible, p_UserID integer) RETURNS integer
+LANGUAGE plpgsql AS $$
+BEGIN
+  IF p_AllowRerun = 0 AND EXISTS (SELECT 1 FROM Clients WHERE ClientID = p_ClientID AND AccountNumbersRun) THEN RETURN 1; END IF;
+  UPDATE UnitAccounts ua SET
+      PriorAccountNumber = CASE WHEN p_CleanUpType = 1 AND coalesce(ua.AccountNumber, '') <> '' THEN ua.AccountNumber ELSE ua.PriorAccountNumber END,
+      AccountNumber2 = CASE WHEN p_CleanUpType = 2 AND coalesce(ua.AccountNumber, '') <> '' THEN ua.AccountNumber ELSE ua.AccountNumber2 END,
+      AccountNumber = left(
       coalesce(nullif(c.ClientCode, ''), c.ClientID::text) || CASE WHEN coalesce(c.AccountNumberUseDelimiter, false) THEN '-' ELSE '' END
-      || lpad(ua.UnitAccountID::text, greatest(coalesce(c.AccountNumberMinLength, 0), 1), '0'), coalesce(nullif($7, 0), 30))
+      || lpad(ua.UnitAccountID::text, greatest(coalesce(c.AccountNumberMinLength, 0), 1), '0'), 30)
   FROM Clients c
-  WHERE c.ClientID = ua.ClientID AND ua.ClientID = $1 AND ($2 = 0 OR ua.GroupID = $2) AND ($3 = 0 OR ua.UnitID = $3)
-    AND ($4 = 0 OR coalesce(ua.AccountNumber, '') = '');
-  UPDATE Clients SET AccountNumbersRun = true WHERE ClientID = $1;
-$$;
+  WHERE c.ClientID = ua.ClientID AND ua.ClientID = p_ClientID AND (p_GroupID = 0 OR ua.GroupID = p_GroupID) AND NOT coalesce(ua.IsDeleted, false)
+    AND (p_DoNotOverwrite = 0 OR coalesce(ua.AccountNumber, '') = '');
+  UPDATE Clients SET AccountNumbersRun = true WHERE ClientID = p_ClientID;
+  RETURN 0;
+END $$;
 
 -- Client.LoadOwnerOccupiedPercent: the share (0-100) of the client's current owner accounts
 -- whose primary contact lives in the home (IsPrimaryOccupant).
@@ -1769,12 +1778,31 @@ LANGUAGE sql STABLE AS $$
   SELECT * FROM DelinquencyStages s WHERE s.ProcessID = $1 AND NOT s.IsDeleted ORDER BY s.DisplayOrder
 $$;
 
--- DelinquencyProcess, DelinquencyProcessing: "EXEC LoadClientDelinquencyStages <ClientID>" -> the stages
--- with the client's overrides (Excluded...).
+-- DelinquencyProcess, DelinquencyProcessing: "EXEC LoadClientDelinquencyStages <ClientID>" -> every stage as
+-- DelinquencyStage(row) reads it, with what the client's override (DelinquencyOverrides) sets in its place, the
+-- template's name, and whether the client left the stage out (Excluded).
+DROP FUNCTION IF EXISTS LoadClientDelinquencyStages(integer);
 CREATE OR REPLACE FUNCTION LoadClientDelinquencyStages(p_ClientID integer) RETURNS TABLE (StageID integer, ProcessID integer, StageName varchar,
-  DisplayOrder integer, ClientID integer, OverrideID integer, Excluded boolean)
+  StageCode varchar, DisplayOrder integer, MasterDisplayOrder integer, TemplateID integer, TemplateName varchar, MailingType integer,
+  CalculationType integer, FollowUpDays integer, ResaleStatusID integer, AdvanceIf boolean, AdvanceMinimumAmount numeric, NoActionIf boolean,
+  NoActionMinimumAmount numeric, RepeatIf boolean, RepeatMinimumAmount numeric, AssessFine boolean, AutoClose boolean,
+  CollateStatementsAndLetters boolean, DoNotAcceptPayment boolean, DoNotAllowWebLogin boolean, DoNotSendViolation boolean, IncludeCoupon boolean,
+  ManualStage boolean, OverrideMailMatrix boolean, SendLetter boolean, SendLetterOptional boolean, SendStatement boolean,
+  SendStatementOptional boolean, SendToAllAddressess boolean, SendToiColligo boolean, ShowOnReports boolean, StatementHold boolean,
+  StatementNote text, ClientID integer, OverrideID integer, Excluded boolean)
 LANGUAGE sql STABLE AS $$
-  SELECT s.StageID, s.ProcessID, s.StageName::varchar, s.DisplayOrder, $1, o.OverrideID, coalesce(o.Excluded, false)
+  SELECT s.StageID, s.ProcessID, s.StageName::varchar, s.StageCode::varchar, coalesce(o.DisplayOrder, s.DisplayOrder), s.MasterDisplayOrder,
+         coalesce(o.TemplateID, s.TemplateID), (SELECT t.Name::varchar FROM Templates t WHERE t.TemplateID = coalesce(o.TemplateID, s.TemplateID)),
+         coalesce(o.MailingType, s.MailingType), coalesce(o.CalculationType, s.CalculationType), coalesce(o.FollowUpDays, s.FollowUpDays),
+         coalesce(o.ResaleStatusID, s.ResaleStatusID), coalesce(o.AdvanceIf, s.AdvanceIf), coalesce(o.AdvanceMinimumAmount, s.AdvanceMinimumAmount),
+         coalesce(o.NoActionIf, s.NoActionIf), coalesce(o.NoActionMinimumAmount, s.NoActionMinimumAmount), coalesce(o.RepeatIf, s.RepeatIf),
+         coalesce(o.RepeatMinimumAmount, s.RepeatMinimumAmount), coalesce(o.AssessFine, s.AssessFine), coalesce(o.AutoClose <> 0, s.AutoClose),
+         coalesce(o.CollateStatementsAndLetters, s.CollateStatementsAndLetters), coalesce(o.DoNotAcceptPayment, s.DoNotAcceptPayment),
+         coalesce(o.DoNotAllowWebLogin, s.DoNotAllowWebLogin), coalesce(o.DoNotSendViolation, s.DoNotSendViolation), coalesce(o.IncludeCoupon, s.IncludeCoupon),
+         coalesce(o.ManualStage, s.ManualStage), coalesce(o.OverrideMailMatrix, s.OverrideMailMatrix), coalesce(o.SendLetter, s.SendLetter),
+         coalesce(o.SendLetterOptional, s.SendLetterOptional), coalesce(o.SendStatement, s.SendStatement), coalesce(o.SendStatementOptional, s.SendStatementOptional),
+         coalesce(o.SendToAllAddressess, s.SendToAllAddressess), coalesce(o.SendToiColligo, s.SendToiColligo), coalesce(o.ShowOnReports, s.ShowOnReports),
+         coalesce(o.StatementHold, s.StatementHold), coalesce(o.StatementNote, s.StatementNote), $1, o.OverrideID, coalesce(o.Excluded, false)
   FROM DelinquencyStages s LEFT JOIN DelinquencyOverrides o ON o.StageID = s.StageID AND o.ClientID = $1 AND NOT o.IsDeleted
   WHERE NOT s.IsDeleted ORDER BY s.ProcessID, s.DisplayOrder
 $$;
@@ -2038,7 +2066,11 @@ $$;
 -- The notification setups: "EXEC LoadNotificationProcesses <ProcessType>" -> the processes of the type
 -- (with a ProcessOrder for their order).
 DROP VIEW IF EXISTS NotificationProcessDetail CASCADE;
-CREATE VIEW NotificationProcessDetail AS SELECT p.*, p.ProcessID AS ProcessOrder FROM NotificationProcesses p;
+-- A delinquency process (type 1) brings its run settings (DelinquencyProcesses of its ID), as DelinquencyProcess(row) reads them.
+CREATE VIEW NotificationProcessDetail AS
+  SELECT p.*, COALESCE(d.ProcessOrder, p.ProcessID) AS ProcessOrder, d.DaysToStartProcess, d.MinimumBalance, d.MaximumBalance, d.GroupTransactions,
+         d.SingleStepProcess, d.CombineFees
+  FROM NotificationProcesses p LEFT JOIN DelinquencyProcesses d ON d.ProcessID = p.ProcessID AND p.ProcessType = 1 AND NOT d.IsDeleted;
 CREATE OR REPLACE FUNCTION LoadNotificationProcesses(p_ProcessType integer) RETURNS SETOF NotificationProcessDetail
 LANGUAGE sql STABLE AS $$
   SELECT * FROM NotificationProcessDetail p WHERE p.ProcessType = $1 AND NOT p.IsDeleted ORDER BY p.ProcessName
@@ -2356,13 +2388,13 @@ LANGUAGE sql AS $$
   DELETE FROM LinkClientToPaymentProvider WHERE ClientID = $1 AND PPID = $2
 $$;
 
--- UnitAccount.Save (a new account): "EXEC UpdateNextDuesAmounts <UnitAccountID>, <ClientID>, '<start>', '<end>'" ->
--- the account's NextDuesAmount: its charges posted in the window (next month).
+-- UnitAccount.Save (a new account), frmNextDuesOptions: "EXEC UpdateNextDuesAmounts <UnitAccountID or 0: all the client's accounts>, <ClientID>,
+-- '<start>', '<end>'" -> each account's NextDuesAmount: its charges posted on the days of the window (next month).
 CREATE OR REPLACE FUNCTION UpdateNextDuesAmounts(p_UnitAccountID integer, p_ClientID integer, p_Start timestamp, p_End timestamp) RETURNS void
 LANGUAGE sql AS $$
   UPDATE UnitAccounts ua SET NextDuesAmount = coalesce((SELECT sum(a.Amount) FROM ARTransactions a JOIN PostingCodes pc ON pc.PostingCodeID = a.PostingCodeID AND pc.Type = 0
-                                                       WHERE a.UnitAccountID = ua.UnitAccountID AND a.PostingDate BETWEEN $3 AND $4 AND NOT a.IsDeleted AND NOT a.Reversed), 0)
-  WHERE ua.UnitAccountID = $1 AND ua.ClientID = $2
+                                                       WHERE a.UnitAccountID = ua.UnitAccountID AND a.PostingDate::date BETWEEN $3::date AND $4::date AND NOT a.IsDeleted AND NOT a.Reversed), 0)
+  WHERE (ua.UnitAccountID = $1 OR $1 = 0) AND ua.ClientID = $2 AND NOT COALESCE(ua.IsDeleted, false)
 $$;
 
 -- CommonFunctions.GetNextDuesAmount: "EXEC GetNextDuesAmountForUnitAccount <UnitAccountID>" (scalar).

@@ -1114,7 +1114,7 @@ LANGUAGE sql AS $$
 $$;
 
 -- DelinquencyProcessing: every client's links of delinquency processes (DPLinks) and of fee types
--- (DFTLinks) to posting codes: two result sets, each handed over as a cursor (the stand-in reads
+-- (DFTLinks, with the fee type's name and the posting code) to posting codes: two result sets, each handed over as a cursor (the stand-in reads
 -- a procedure's cursors as its result sets).
 CREATE OR REPLACE FUNCTION LoadClientDelinquencySettings()
 RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
@@ -1124,7 +1124,8 @@ BEGIN
   EXECUTE 'DECLARE loadclientdelinquencysettings_dp CURSOR WITH HOLD FOR
     SELECT l.DelinquencyProcessID, l.ClientID, l.PostingCodeID FROM LinkClientPCtoDelinquencyProcess l ORDER BY l.ClientID, l.DelinquencyProcessID';
   EXECUTE 'DECLARE loadclientdelinquencysettings_dft CURSOR WITH HOLD FOR
-    SELECT l.FeeTypeID, l.ClientID, l.PostingCodeID FROM LinkClientPCtoDelinquencyFeeType l ORDER BY l.ClientID, l.FeeTypeID';
+    SELECT l.FeeTypeID, l.ClientID, l.PostingCodeID, f.FeeTypeName, pc.PostingCode FROM LinkClientPCtoDelinquencyFeeType l
+    LEFT JOIN DelinquencyFeeTypes f ON f.FeeTypeID = l.FeeTypeID LEFT JOIN PostingCodes pc ON pc.PostingCodeID = l.PostingCodeID ORDER BY l.ClientID, l.FeeTypeID';
   RETURN NEXT 'loadclientdelinquencysettings_dp';
   RETURN NEXT 'loadclientdelinquencysettings_dft';
 END $$;
@@ -1879,13 +1880,20 @@ RETURNS TABLE (CouponTotal integer) LANGUAGE sql AS $$
   WHERE ua.ClientID = p_clientid AND NOT COALESCE(b.IsDeleted, false) AND (p_billingrecordid IS NULL OR b.BillingRecordID = p_billingrecordid);
 $$;
 
--- 070 CouponPrinting: a new owner's billing records on a transaction account.
+-- 070 CouponPrinting: a new owner's billing records on a transaction account (those of the account and those billing its
+-- home), with the record's rounding and posting day and the home's square feet, billing value and parameter value.
 CREATE OR REPLACE FUNCTION LoadNewOwnerCouponData(p_unitaccountid integer, p_tacctid integer)
 RETURNS TABLE (BillingRecordID integer, UnitAccountID integer, PostingCodeID integer, TAcctID integer, Amount numeric(19,4), Frequency integer, StartDate timestamp,
                EndDate timestamp, CalcType integer, Rounding integer, BillableSQFT integer, BillingValue numeric(19,4), PercentValue numeric(19,4), PostingDay integer)
 LANGUAGE sql AS $$
-  SELECT b.BillingRecordID, b.UnitAccountID, b.PostingCodeID, b.TAcctID, b.Amount, b.Frequency, b.StartDate, b.EndDate, b.CalcType, 0, 0, 1::numeric, 100::numeric, 1
-  FROM BillingRecords b WHERE b.UnitAccountID = p_unitaccountid AND (COALESCE(p_tacctid, 0) = 0 OR b.TAcctID = p_tacctid) AND NOT COALESCE(b.IsDeleted, false)
+  SELECT b.BillingRecordID, ua.UnitAccountID, b.PostingCodeID, b.TAcctID, b.Amount, b.Frequency, b.StartDate, b.EndDate, b.CalcType, COALESCE(b.Rounding, 0),
+         COALESCE(u.BillableSQFT, 0), COALESCE(u.BillingValue, 0),
+         COALESCE((SELECT d.ParameterValue FROM UnitBillingParameterDetails d WHERE d.UnitID = ua.UnitID AND d.ParameterID = b.CalcType ORDER BY d.ID LIMIT 1), 0)::numeric(19,4),
+         COALESCE(b.PostingDay, 1)
+  FROM UnitAccounts ua LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  JOIN BillingRecords b ON b.UnitAccountID = ua.UnitAccountID
+                        OR (COALESCE(b.UnitAccountID, 0) = 0 AND EXISTS (SELECT 1 FROM BillingRecordItems i WHERE i.BillingRecordID = b.BillingRecordID AND i.UnitID = ua.UnitID))
+  WHERE ua.UnitAccountID = p_unitaccountid AND (COALESCE(p_tacctid, 0) = 0 OR b.TAcctID = p_tacctid) AND NOT COALESCE(b.IsDeleted, false)
   ORDER BY b.StartDate, b.BillingRecordID;
 $$;
 
@@ -2199,7 +2207,9 @@ BEGIN
   EXECUTE format('DECLARE loadclientdelinquencysettingsbyclient_dp CURSOR WITH HOLD FOR
     SELECT l.DelinquencyProcessID, l.ClientID, l.PostingCodeID FROM LinkClientPCtoDelinquencyProcess l WHERE l.ClientID = %s ORDER BY l.DelinquencyProcessID', COALESCE(p_clientid, 0));
   EXECUTE format('DECLARE loadclientdelinquencysettingsbyclient_dft CURSOR WITH HOLD FOR
-    SELECT l.FeeTypeID, l.ClientID, l.PostingCodeID FROM LinkClientPCtoDelinquencyFeeType l WHERE l.ClientID = %s ORDER BY l.FeeTypeID', COALESCE(p_clientid, 0));
+    SELECT l.FeeTypeID, l.ClientID, l.PostingCodeID, f.FeeTypeName, pc.PostingCode FROM LinkClientPCtoDelinquencyFeeType l
+    LEFT JOIN DelinquencyFeeTypes f ON f.FeeTypeID = l.FeeTypeID LEFT JOIN PostingCodes pc ON pc.PostingCodeID = l.PostingCodeID
+    WHERE l.ClientID = %s ORDER BY l.FeeTypeID', COALESCE(p_clientid, 0));
   RETURN NEXT 'loadclientdelinquencysettingsbyclient_dp';
   RETURN NEXT 'loadclientdelinquencysettingsbyclient_dft';
 END $$;

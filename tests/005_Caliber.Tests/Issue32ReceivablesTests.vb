@@ -111,4 +111,29 @@ Public Class Issue32ReceivablesTests
                 End Sub)
     End Sub
 
+    ' Next dues (frmNextDuesOptions, this client): every account of the association gets the dues
+    ' charged in the chosen window.
+    <Fact>
+    Public Sub NextDues_ForTheClient_UpdatesEachOfItsAccounts()
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmNextDuesOptions(Caliber.frmNextDuesOptions.DuesOptions.ThisClient, 0)
+                        CType(Member(f, "_dpStart"), Object).Value = New Date(2026, 1, 1)
+                        CType(Member(f, "_dpEnd"), Object).Value = New Date(2026, 1, 31)
+                        Invoke(f, "RunUpdateForClient", 1)
+                    End Using
+                End Sub)
+        Assert.Equal("150.00|150.00|175.00", CStr(Scalar("SELECT string_agg(round(NextDuesAmount, 2)::text, '|' ORDER BY UnitAccountID) FROM UnitAccounts WHERE ClientID = 1")))
+    End Sub
+
+    ' Coupon books of a new owner (CouponPrinting): a per-unit billing record of the home is billed
+    ' at the home's billing value, rounded as the record says.
+    <Fact>
+    Public Sub NewOwnerCoupons_BillAPerUnitRecordAtTheHomesValue()
+        Dim er As String = ""
+        Assert.True(mDB.Data.ExecuteSQL("UPDATE Units SET BillingValue = 2.5 WHERE UnitID = 2; UPDATE BillingRecords SET CalcType = -3, Amount = 61, Rounding = 1 WHERE BillingRecordID = 1", er), er)
+        Dim coupons As New ArrayList, first As Date, last As Date
+        Assert.True(New BelteLin.CouponPrinting().GetCouponsObjectsOrig(2, 1, New Date(2026, 1, 1), New Date(2026, 12, 31), first, last, coupons, False, er), er)
+        Assert.NotEmpty(coupons)
+        Assert.All(coupons.Cast(Of BelteLin.CouponObject)(), Sub(c) Assert.Equal(153D, c.Amount))
+    End Sub
 End Class
