@@ -1249,13 +1249,27 @@ LANGUAGE sql AS $$
   ORDER BY ua.AccountNumber, o.PostingDate, o.ARTransactionID;
 $$;
 
+-- (HasConfiguredStage: the first stage of a delinquency process the client links the charge's posting code to, if any; the
+-- client's code and name; the charge's delinquency stage and date; the account's most advanced open stage; the owner's language.)
+DROP FUNCTION IF EXISTS LoadOpenDelinquencyChargesByClientAndPC(integer, timestamp, timestamp, text);
 CREATE OR REPLACE FUNCTION LoadOpenDelinquencyChargesByClientAndPC(p_clientid integer, p_from timestamp, p_to timestamp, p_pcfilter text)
 RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, UnitID integer, GroupID integer, AccountNumber varchar, TAcctID integer, TacctName varchar,
                PostingCodeID integer, PostingCode varchar, CostCenterID integer, PostingDate timestamp, Description varchar, Amount numeric(19,4), Balance numeric(19,4),
-               IsCurrent boolean, DelinquencyID integer, IsInterest boolean)
+               IsCurrent boolean, DelinquencyID integer, IsInterest boolean, HasConfiguredStage integer, ClientCode varchar, ClientName varchar, StageID integer,
+               MaxDelinquencyStageID integer, MaxDelinquencyStage varchar, MaxDelinquencyStageDisplayOrder integer, LastActionDate timestamp, PreferredLanguage integer)
 LANGUAGE plpgsql AS $$
 BEGIN
-  RETURN QUERY EXECUTE 'SELECT t.* FROM payments_open_charges($1, NULL, $2, $3) t WHERE ' || COALESCE(NULLIF(trim(p_pcfilter), ''), 'true')
+  RETURN QUERY EXECUTE 'SELECT t.*, (SELECT min(s.StageID) FROM LinkClientPCtoDelinquencyProcess l JOIN DelinquencyStages s ON s.ProcessID = l.DelinquencyProcessID
+                                     AND NOT s.IsDeleted WHERE l.ClientID = t.ClientID AND l.PostingCodeID = t.PostingCodeID),
+           c.ClientCode::varchar, c.ClientName::varchar, COALESCE(d.StageID, 0), COALESCE(m.StageID, 0), m.StageName::varchar, COALESCE(m.DisplayOrder, 0),
+           d.DelinquencyDate, (SELECT ct.PreferredLanguageId FROM LinkContactToUnitAccount lc JOIN Contacts ct ON ct.ContactID = lc.ContactID
+                               WHERE lc.UnitAccountID = t.UnitAccountID ORDER BY lc.IsPrimary DESC, lc.ContactID LIMIT 1)
+    FROM payments_open_charges($1, NULL, $2, $3) t JOIN Clients c ON c.ClientID = t.ClientID
+    LEFT JOIN Delinquencies d ON d.DelinquencyID = t.DelinquencyID AND NOT d.IsDeleted
+    LEFT JOIN LATERAL (SELECT s.StageID, s.StageName, s.DisplayOrder FROM Delinquencies x JOIN DelinquencyStages s ON s.StageID = x.StageID
+                       WHERE x.UnitAccountID = t.UnitAccountID AND x.TAcctID = t.TAcctID AND COALESCE(x.Closed, 0) = 0 AND NOT x.IsDeleted
+                       ORDER BY s.DisplayOrder DESC LIMIT 1) m ON true
+    WHERE ' || COALESCE(NULLIF(trim(p_pcfilter), ''), 'true')
     USING p_clientid, p_from, p_to;
 END $$;
 
