@@ -648,8 +648,8 @@ INSERT INTO ClientDetails (ClientID) SELECT c.ClientID FROM Clients c WHERE NOT 
 
 -- Receivables and billing (issue 32): coupon settings of both associations (frmRunCoupons, statements); the operating cash
 -- accounts draft homeowner ACH and Tom Baker (WCH-0003) and Priya Shah (HVR-0101) draft by ACH as Ana Silva does; the
--- lockbox import type's destination columns and a lockbox import definition of First Community Bank (a comma-separated
--- file: account number, amount, check number, date); the January payments of Willow Creek applied to its January
+-- lockbox import type's destination columns and a lockbox import definition of First Community Bank (a text file of
+-- comma-separated lines: account number, amount, check number, date); the January payments of Willow Creek applied to its January
 -- assessments; a delinquency process with two stages and their late fees, and an interest process, for Willow Creek HOA.
 INSERT INTO ClientCouponSettings (ClientID, ClientCouponTypeID, ClientCouponCode, ClientVendorCode, ClientCouponMailCode, BACClientCode, BACClientSuffix,
                                   Message1, Message2, ModifiedBy, LastModified) VALUES
@@ -683,10 +683,18 @@ SELECT 'First Community Bank Lockbox', 1, 1, 3, 1, convert_to(
   '<mChkIncludesHeader>True</mChkIncludesHeader><mChkIgnoreLastRows>False</mChkIgnoreLastRows><mNDEndingRow>0</mNDEndingRow><mNDHeaderRow>1</mNDHeaderRow>' ||
   '<mNDFirstDataRow>2</mNDFirstDataRow><mNDStartingRow>0</mNDStartingRow><mNDIgnoreLastRowCount>0</mNDIgnoreLastRowCount><mRDOInsertOnly>True</mRDOInsertOnly>' ||
   '<mRDOAllowUpdate>False</mRDOAllowUpdate><mRDOInsertAny>False</mRDOInsertAny></Properties><DestColumns>' ||
-  '<Column><ColumnName>AccountNumber</ColumnName><SourceCols><SourceColName>Account</SourceColName></SourceCols></Column>' ||
-  '<Column><ColumnName>CreditAmount</ColumnName><SourceCols><SourceColName>Amount</SourceColName></SourceCols></Column>' ||
-  '<Column><ColumnName>RefNumber</ColumnName><SourceCols><SourceColName>Check</SourceColName></SourceCols></Column>' ||
-  '<Column><ColumnName>PostingDate</ColumnName><SourceCols><SourceColName>Date</SourceColName></SourceCols></Column>' ||
+  '<Column><ColumnName>AccountNumber</ColumnName><SourceCols><SourceColName>Data</SourceColName></SourceCols><Transforms><Transform>' ||
+  '<TransformType>1</TransformType><Delimiter>,</Delimiter><SectionCount>4</SectionCount><UseSectionNumber>1</UseSectionNumber>' ||
+  '<SourceColName>Data</SourceColName><DestColName>AccountNumber</DestColName></Transform></Transforms></Column>' ||
+  '<Column><ColumnName>CreditAmount</ColumnName><SourceCols><SourceColName>Data</SourceColName></SourceCols><Transforms><Transform>' ||
+  '<TransformType>1</TransformType><Delimiter>,</Delimiter><SectionCount>4</SectionCount><UseSectionNumber>2</UseSectionNumber>' ||
+  '<SourceColName>Data</SourceColName><DestColName>CreditAmount</DestColName></Transform></Transforms></Column>' ||
+  '<Column><ColumnName>RefNumber</ColumnName><SourceCols><SourceColName>Data</SourceColName></SourceCols><Transforms><Transform>' ||
+  '<TransformType>1</TransformType><Delimiter>,</Delimiter><SectionCount>4</SectionCount><UseSectionNumber>3</UseSectionNumber>' ||
+  '<SourceColName>Data</SourceColName><DestColName>RefNumber</DestColName></Transform></Transforms></Column>' ||
+  '<Column><ColumnName>PostingDate</ColumnName><SourceCols><SourceColName>Data</SourceColName></SourceCols><Transforms><Transform>' ||
+  '<TransformType>1</TransformType><Delimiter>,</Delimiter><SectionCount>4</SectionCount><UseSectionNumber>4</UseSectionNumber>' ||
+  '<SourceColName>Data</SourceColName><DestColName>PostingDate</DestColName></Transform></Transforms></Column>' ||
   '</DestColumns></ImportProcess>', 'UTF8')
 FROM ImportTypes t WHERE t.ImportTypeEnum = 1;
 INSERT INTO ImportLinkToBank (ImportDefID, BankID) SELECT d.ImportDefinitionID, 1 FROM ImportDefinitions d WHERE d.DefinitionName = 'First Community Bank Lockbox';

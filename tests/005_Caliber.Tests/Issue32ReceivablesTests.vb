@@ -14,6 +14,7 @@ Public Class Issue32ReceivablesTests
         mDB = db
         Caliber.Globals.DT = mDB.Data
         Common_Objects.Globals.DT = mDB.Data
+        DataImport.Globals.DT = mDB.Data
         GetType(Delinquency.Delinquency).Assembly.GetType("Delinquency.Globals").GetField("_mDT", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, mDB.Data)
         SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
         Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
@@ -37,27 +38,42 @@ Public Class Issue32ReceivablesTests
     End Function
 
     ' Billing entry (frmBilling): a charge entered for two homes, once their association is picked
-    ' (which loads its owners, codes and accounts), is posted to both homes' ledgers.
+    ' (which loads its owners, codes and accounts), is posted to both homes' ledgers. The posting
+    ' runs on a UI thread of its own that may not keep the run waiting: a message box left up (the
+    ' batch number refused) fails the test instead of holding it.
     <Fact>
     Public Sub BillingEntry_OfTwoHomes_PostsACharge()
         Caliber.Globals.gCore.LoadStubs()
-        Sta.Run(Sub()
-                    Using f As New Caliber.frmBilling(False, 600, 900, 0, 0)
-                        Invoke(f, "BuildSource")
-                        Dim er As String = ""
-                        Dim args As Object() = {1, er}
-                        Assert.True(CBool(Invoke(f, "LoadClientChildren", args)), CStr(args(1)))
-                        Dim master = CType(Member(f, "mDSClients"), DataSet).Tables("Master")
-                        For Each account In {2, 3}
-                            Dim r = master.NewRow()
-                            r("Client Name") = 1 : r("Account #") = account : r("Transaction Account") = 2 : r("Posting Code") = 2
-                            r("Posting Date") = New Date(2026, 2, 10) : r("Description") = "Pool key" : r("Amount") = 40D
-                            master.Rows.Add(r)
-                        Next
-                        Invoke(f, "PostEntriesGroupedThreaded")
-                    End Using
-                End Sub)
+        Dim failure As Exception = Nothing
+        Dim ui As New Threading.Thread(Sub()
+                                           Try
+                                               PostTwoHomes()
+                                           Catch ex As Exception
+                                               failure = ex
+                                           End Try
+                                       End Sub) With {.IsBackground = True}
+        ui.SetApartmentState(Threading.ApartmentState.STA)
+        ui.Start()
+        Assert.True(ui.Join(TimeSpan.FromMinutes(2)), "the posting did not end (a message box is up)")
+        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
         Assert.Equal(2L, CLng(Scalar("SELECT count(*) FROM ARTransactions WHERE Description = 'Pool key' AND Amount = 40 AND UnitAccountID IN (2, 3)")))
+    End Sub
+
+    Private Sub PostTwoHomes()
+        Threading.SynchronizationContext.SetSynchronizationContext(New System.Windows.Forms.WindowsFormsSynchronizationContext())
+        Using f As New Caliber.frmBilling(False, 600, 900, 0, 0)
+            Invoke(f, "BuildSource")
+            Dim args As Object() = {1, ""}
+            Assert.True(CBool(Invoke(f, "LoadClientChildren", args)), CStr(args(1)))
+            Dim master = CType(Member(f, "mDSClients"), DataSet).Tables("Master")
+            For Each account In {2, 3}
+                Dim r = master.NewRow()
+                r("Client Name") = 1 : r("Account #") = account : r("Transaction Account") = 2 : r("Posting Code") = 2
+                r("Posting Date") = New Date(2026, 2, 10) : r("Description") = "Pool key" : r("Amount") = 40D
+                master.Rows.Add(r)
+            Next
+            Invoke(f, "PostEntriesGroupedThreaded")
+        End Using
     End Sub
 
     ' Statement layouts (FrmStatementLayout, Print Test Statement): the test page, made with no
