@@ -1116,11 +1116,39 @@ RETURNS TABLE (UnitAccountID integer, ContactID integer, TAcctID integer, TAcctN
 LANGUAGE sql AS $$ SELECT * FROM billing_statement_lines(NULL, p_UnitAccountID, p_PrevDate, p_CurDate, p_UseLastZeroBalanceDate) $$;
 
 -- StatementDataLoader: "EXEC GetPeriodStatementDataByClient clientID, start, end" -> every account's lines of the client (the
--- loader asks for the period in slices, keeping the first slice's opening and the last slice's closing balances).
+-- loader asks for the period in slices, keeping the first slice's opening and the last slice's closing balances), with what
+-- Statements prints beside them: the account number and group, the client's names, billing address and QR choice, the
+-- entry's reference number, the recipient (the line's contact, at the home's address when the contact's is the home's) and
+-- the home's address.
+DROP FUNCTION IF EXISTS GetPeriodStatementDataByClient(integer, timestamp, timestamp);
 CREATE OR REPLACE FUNCTION GetPeriodStatementDataByClient(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp)
 RETURNS TABLE (UnitAccountID integer, ContactID integer, TAcctID integer, TAcctName varchar, "Date" timestamp, Description varchar, Amount numeric(19,4),
-               OpenAmount numeric(19,4), SortOrder integer, DateCreated timestamp, ARTransactionID integer, PostingCodeID integer)
-LANGUAGE sql AS $$ SELECT * FROM billing_statement_lines(p_ClientID, NULL, p_StartDate, p_EndDate, false) $$;
+               OpenAmount numeric(19,4), SortOrder integer, DateCreated timestamp, ARTransactionID integer, PostingCodeID integer,
+               AccountNumber varchar, GroupID integer, ClientName varchar, ClientLegalName varchar, BillingAddress1 varchar, BillingAddress2 varchar,
+               BillingCity varchar, BillingState varchar, BillingZip varchar, BillingPhone varchar, IncludeQRCodeStatements boolean, RefNumber varchar,
+               r_DisplayName varchar, r_Entity varchar, r_FirstName varchar, r_LastName varchar, r_InCareOf varchar, r_UnitNumber varchar,
+               r_Address1 varchar, r_Address2 varchar, r_City varchar, r_State varchar, r_ZipCode varchar, r_Country varchar,
+               u_UnitNumber varchar, u_LotNumber varchar, u_Address1 varchar, u_Address2 varchar, u_City varchar, u_State varchar, u_ZipCode varchar)
+LANGUAGE sql AS $$
+  SELECT l.*, ua.AccountNumber::varchar, COALESCE(ua.GroupID, u.GroupID), c.ClientName::varchar, c.LegalName::varchar, c.BillingAddress1::varchar,
+         c.BillingAddress2::varchar, c.BillingCity::varchar, c.BillingState::varchar, c.BillingZip::varchar, c.BillingPhone::varchar,
+         COALESCE(c.IncludeQRCodeStatements, false), a.RefNumber::varchar,
+         COALESCE(ct.DisplayName, ua.OfficialDeedNames)::varchar, ct.Entity::varchar, COALESCE(ct.FirstName1, ct.FirstName)::varchar,
+         COALESCE(ct.LastName1, ct.LastName)::varchar, ct.InCareOf::varchar,
+         (CASE WHEN ct.ContactID IS NULL OR ct.SameAsUnit THEN u.UnitNumber ELSE ct.UnitNumber END)::varchar,
+         (CASE WHEN ct.ContactID IS NULL OR ct.SameAsUnit THEN u.Address1 ELSE ct.Address1 END)::varchar,
+         (CASE WHEN ct.ContactID IS NULL OR ct.SameAsUnit THEN u.Address2 ELSE ct.Address2 END)::varchar,
+         (CASE WHEN ct.ContactID IS NULL OR ct.SameAsUnit THEN u.City ELSE ct.City END)::varchar,
+         (CASE WHEN ct.ContactID IS NULL OR ct.SameAsUnit THEN u.State ELSE ct.State END)::varchar,
+         (CASE WHEN ct.ContactID IS NULL OR ct.SameAsUnit THEN u.ZipCode ELSE ct.ZipCode END)::varchar,
+         (CASE WHEN ct.ContactID IS NULL OR ct.SameAsUnit THEN u.Country ELSE ct.Country END)::varchar,
+         u.UnitNumber::varchar, u.LotNumber::varchar, u.Address1::varchar, u.Address2::varchar, u.City::varchar, u.State::varchar, u.ZipCode::varchar
+  FROM billing_statement_lines(p_ClientID, NULL, p_StartDate, p_EndDate, false) l
+  JOIN UnitAccounts ua ON ua.UnitAccountID = l.UnitAccountID JOIN Clients c ON c.ClientID = ua.ClientID
+  LEFT JOIN Units u ON u.UnitID = ua.UnitID LEFT JOIN Contacts ct ON ct.ContactID = l.ContactID
+  LEFT JOIN ARTransactions a ON a.ARTransactionID = l.ARTransactionID AND l.ARTransactionID > 0
+  ORDER BY 1, 2, 3, 9, 5, 11;
+$$;
 
 -- frmRunStatements: "EXEC [LoadUnitAccountsForStatementsFromClientByBank] clientID, bankID, 1, includeCurrent, includePrior" ->
 -- the client's accounts (current owners, and prior owners with includePrior) with owner, home and balance, when the client
