@@ -723,3 +723,6 @@ INSERT INTO LinkClientPCtoDelinquencyFeeType (FeeTypeID, ClientID, PostingCodeID
 INSERT INTO InterestProcesses (ClientID, ProcessName, ProcessDescription, PostingCodeID, LateDayCount, Percentage, Interval, CostCenterOption, CostCenterID, CreatedBy)
 VALUES (1, 'Past-due interest', '18% a year on assessments 30 days late', 2, 30, 18, 2, 0, 1, 1);
 INSERT INTO InterestProcess_PostingCodes (InterestProcessID, PostingCodeID) SELECT p.ProcessID, 1 FROM InterestProcesses p WHERE p.ProcessName = 'Past-due interest';
+INSERT INTO InterestRunProcesses (ProcessName, Description, CreatedBy) VALUES ('Monthly interest', 'Interest on past-due assessments', 1);
+INSERT INTO LinkInterestProcessToInterestRunProcess (ProcessID, RunProcessID)
+SELECT p.ProcessID, r.RunProcessID FROM InterestProcesses p, InterestRunProcesses r WHERE p.ProcessName = 'Past-due interest' AND r.ProcessName = 'Monthly interest';
