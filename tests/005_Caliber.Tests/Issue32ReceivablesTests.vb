@@ -38,29 +38,18 @@ Public Class Issue32ReceivablesTests
     End Function
 
     ' Billing entry (frmBilling): a charge entered for two homes, once their association is picked
-    ' (which loads its owners, codes and accounts), is posted to both homes' ledgers. The posting
-    ' runs on a UI thread of its own that may not keep the run waiting: a message box left up (the
-    ' batch number refused) fails the test instead of holding it.
+    ' (which loads its owners, codes and accounts), is posted to both homes' ledgers, in a batch of
+    ' its own (the batch number the posting asks for first; refused, it shows a message box).
     <Fact>
     Public Sub BillingEntry_OfTwoHomes_PostsACharge()
+        Dim batch As Integer, er As String = ""
+        Assert.True(BelteLin.Globals.GetNextBatchID(5, "Billing", Now, "", mDB.Data, batch, er), "no batch number: " & er)
         Caliber.Globals.gCore.LoadStubs()
-        Dim failure As Exception = Nothing
-        Dim ui As New Threading.Thread(Sub()
-                                           Try
-                                               PostTwoHomes()
-                                           Catch ex As Exception
-                                               failure = ex
-                                           End Try
-                                       End Sub) With {.IsBackground = True}
-        ui.SetApartmentState(Threading.ApartmentState.STA)
-        ui.Start()
-        Assert.True(ui.Join(TimeSpan.FromMinutes(2)), "the posting did not end (a message box is up)")
-        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
+        Sta.Run(AddressOf PostTwoHomes)
         Assert.Equal(2L, CLng(Scalar("SELECT count(*) FROM ARTransactions WHERE Description = 'Pool key' AND Amount = 40 AND UnitAccountID IN (2, 3)")))
     End Sub
 
     Private Sub PostTwoHomes()
-        Threading.SynchronizationContext.SetSynchronizationContext(New System.Windows.Forms.WindowsFormsSynchronizationContext())
         Using f As New Caliber.frmBilling(False, 600, 900, 0, 0)
             Invoke(f, "BuildSource")
             Dim args As Object() = {1, ""}
@@ -162,5 +151,26 @@ Public Class Issue32ReceivablesTests
         Assert.True(New Caliber.DelinquencyProcessing(SharedObjects.Globals.gUsr).RunInterestProcess(processes, ds, New Date(2026, 3, 2), True, New Date(2000, 1, 1),
                                                                                                     True, False, Nothing, New List(Of Integer) From {1}, er), er)
         Assert.Equal({"WCH-0002", "WCH-0003"}, ds.Tables("Interest").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("AccountNumber"))).Distinct().OrderBy(Function(x) x).ToArray())
+    End Sub
+
+    ' Outgoing ACH (frmMain, AP > outgoing ACH file): a vendor payment by ACH from the operating
+    ' cash of Willow Creek (its PaymentGLAccountID, as SavePayment keeps it) is offered under the
+    ' association for the bank's file.
+    <Fact>
+    Public Sub OutgoingACH_OffersThePaymentFromTheBanksAccount()
+        Dim er As String = ""
+        Assert.True(mDB.Data.ExecuteSQL("INSERT INTO Payments (ClientID, PaymentGLAccountID, PaymentCCID, PayeeName, PayeeType, PayeeID, PaymentType, Amount, PaymentDate, CreatedBy) " &
+                                        "VALUES (1, 1, 1, 'Green Lawn Care', 14, 1, 7, 120, '2026-03-01', 1)", er), er)
+        Dim mds As New DataSet
+        Assert.True(mDB.Data.SelectFill("EXEC GetOutgoingACHClientsPerBank 1, " & AlmeVo.xNullFunctions.dNull(New Date(2026, 3, 31), 1), "Clients", mds, er), er)
+        Assert.True(mDB.Data.SelectFill("EXEC GetOutgoingACHClientItemsPerBank 1, " & AlmeVo.xNullFunctions.dNull(New Date(2026, 3, 31), 1), "Items", mds, er), er)
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmClientAndpaymentSelect(mds)
+                        Dim tree = CType(Member(f, "_tvMain"), DevExpress.XtraTreeList.TreeList)
+                        Dim client = Assert.Single(tree.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)())
+                        Assert.Equal("Willow Creek HOA", CStr(client.GetValue(0)))
+                        Assert.StartsWith("Green Lawn Care", CStr(Assert.Single(client.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)()).GetValue(0)))
+                    End Using
+                End Sub)
     End Sub
 End Class
