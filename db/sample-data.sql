@@ -648,9 +648,9 @@ INSERT INTO ClientDetails (ClientID) SELECT c.ClientID FROM Clients c WHERE NOT 
 
 -- Receivables and billing (issue 32): coupon settings of both associations (frmRunCoupons, statements); the operating cash
 -- accounts draft homeowner ACH and Tom Baker (WCH-0003) and Priya Shah (HVR-0101) draft by ACH as Ana Silva does; the
--- lockbox import type's destination columns and a lockbox import definition of First Community Bank (a comma-separated
--- file: account number, amount, check number, date); a delinquency process with two stages and their late fees, and an
--- interest process, for Willow Creek HOA.
+-- lockbox import type's destination columns and a lockbox import definition of First Community Bank (a text file of
+-- comma-separated lines: account number, amount, check number, date); the January payments of Willow Creek applied to its January
+-- assessments; a delinquency process with two stages and their late fees, and an interest process, for Willow Creek HOA.
 INSERT INTO ClientCouponSettings (ClientID, ClientCouponTypeID, ClientCouponCode, ClientVendorCode, ClientCouponMailCode, BACClientCode, BACClientSuffix,
                                   Message1, Message2, ModifiedBy, LastModified) VALUES
   (1, 1, 'WCH', 'V01', 1, 'WCH', '01', 'Thank you for your payment', 'Dues are due on the 1st', 1, '2026-01-02'),
@@ -683,14 +683,26 @@ SELECT 'First Community Bank Lockbox', 1, 1, 3, 1, convert_to(
   '<mChkIncludesHeader>True</mChkIncludesHeader><mChkIgnoreLastRows>False</mChkIgnoreLastRows><mNDEndingRow>0</mNDEndingRow><mNDHeaderRow>1</mNDHeaderRow>' ||
   '<mNDFirstDataRow>2</mNDFirstDataRow><mNDStartingRow>0</mNDStartingRow><mNDIgnoreLastRowCount>0</mNDIgnoreLastRowCount><mRDOInsertOnly>True</mRDOInsertOnly>' ||
   '<mRDOAllowUpdate>False</mRDOAllowUpdate><mRDOInsertAny>False</mRDOInsertAny></Properties><DestColumns>' ||
-  '<Column><ColumnName>AccountNumber</ColumnName><SourceCols><SourceColName>Account</SourceColName></SourceCols></Column>' ||
-  '<Column><ColumnName>CreditAmount</ColumnName><SourceCols><SourceColName>Amount</SourceColName></SourceCols></Column>' ||
-  '<Column><ColumnName>RefNumber</ColumnName><SourceCols><SourceColName>Check</SourceColName></SourceCols></Column>' ||
-  '<Column><ColumnName>PostingDate</ColumnName><SourceCols><SourceColName>Date</SourceColName></SourceCols></Column>' ||
+  '<Column><ColumnName>AccountNumber</ColumnName><SourceCols><SourceColName>Data</SourceColName></SourceCols><Transforms><Transform>' ||
+  '<TransformType>1</TransformType><Delimiter>,</Delimiter><SectionCount>4</SectionCount><UseSectionNumber>1</UseSectionNumber>' ||
+  '<SourceColName>Data</SourceColName><DestColName>AccountNumber</DestColName></Transform></Transforms></Column>' ||
+  '<Column><ColumnName>CreditAmount</ColumnName><SourceCols><SourceColName>Data</SourceColName></SourceCols><Transforms><Transform>' ||
+  '<TransformType>1</TransformType><Delimiter>,</Delimiter><SectionCount>4</SectionCount><UseSectionNumber>2</UseSectionNumber>' ||
+  '<SourceColName>Data</SourceColName><DestColName>CreditAmount</DestColName></Transform></Transforms></Column>' ||
+  '<Column><ColumnName>RefNumber</ColumnName><SourceCols><SourceColName>Data</SourceColName></SourceCols><Transforms><Transform>' ||
+  '<TransformType>1</TransformType><Delimiter>,</Delimiter><SectionCount>4</SectionCount><UseSectionNumber>3</UseSectionNumber>' ||
+  '<SourceColName>Data</SourceColName><DestColName>RefNumber</DestColName></Transform></Transforms></Column>' ||
+  '<Column><ColumnName>PostingDate</ColumnName><SourceCols><SourceColName>Data</SourceColName></SourceCols><Transforms><Transform>' ||
+  '<TransformType>1</TransformType><Delimiter>,</Delimiter><SectionCount>4</SectionCount><UseSectionNumber>4</UseSectionNumber>' ||
+  '<SourceColName>Data</SourceColName><DestColName>PostingDate</DestColName></Transform></Transforms></Column>' ||
   '</DestColumns></ImportProcess>', 'UTF8')
 FROM ImportTypes t WHERE t.ImportTypeEnum = 1;
 INSERT INTO ImportLinkToBank (ImportDefID, BankID) SELECT d.ImportDefinitionID, 1 FROM ImportDefinitions d WHERE d.DefinitionName = 'First Community Bank Lockbox';
 
+INSERT INTO AppliedPayments (ARTransChargeID, ARTransPaymentID, Amount, PostingDate, ApplicationType)
+SELECT c.ARTransactionID, p.ARTransactionID, -p.Amount, p.PostingDate, 0 FROM ARTransactions p
+JOIN ARTransactions c ON c.UnitAccountID = p.UnitAccountID AND c.PostingCodeID = 1 AND c.PostingDate = '2026-01-01'
+WHERE p.ClientID = 1 AND p.PostingCodeID = 3 AND p.PostingDate < '2026-02-01';
 INSERT INTO DelinquencyFeeTypes (FeeTypeName) VALUES ('Late Fee'), ('Collection Fee');
 INSERT INTO NotificationProcesses (ProcessName, ProcessType, IsDefaultProcess, TAcctID, ClientID) VALUES ('Standard Collections', 1, true, 1, 0);
 INSERT INTO DelinquencyProcesses (ProcessID, ProcessName, ProcessType, DaysToStartProcess, MinimumBalance, MaximumBalance, GroupTransactions,
@@ -706,7 +718,7 @@ SELECT s.StageID, s.ProcessID, s.StageName || ' fee', CASE WHEN s.DisplayOrder =
        (SELECT f.FeeTypeID FROM DelinquencyFeeTypes f WHERE f.FeeTypeName = CASE WHEN s.DisplayOrder = 1 THEN 'Late Fee' ELSE 'Collection Fee' END), false, 2
 FROM DelinquencyStages s JOIN NotificationProcesses p ON p.ProcessID = s.ProcessID AND p.ProcessName = 'Standard Collections';
 INSERT INTO LinkClientPCtoDelinquencyProcess (DelinquencyProcessID, ClientID, PostingCodeID)
-SELECT p.ProcessID, 1, 2 FROM NotificationProcesses p WHERE p.ProcessName = 'Standard Collections';
+SELECT p.ProcessID, 1, 1 FROM NotificationProcesses p WHERE p.ProcessName = 'Standard Collections';
 INSERT INTO LinkClientPCtoDelinquencyFeeType (FeeTypeID, ClientID, PostingCodeID) SELECT f.FeeTypeID, 1, 2 FROM DelinquencyFeeTypes f;
 INSERT INTO InterestProcesses (ClientID, ProcessName, ProcessDescription, PostingCodeID, LateDayCount, Percentage, Interval, CostCenterOption, CostCenterID, CreatedBy)
 VALUES (1, 'Past-due interest', '18% a year on assessments 30 days late', 2, 30, 18, 2, 0, 1, 1);
@@ -838,3 +850,6 @@ CROSS JOIN LATERAL (VALUES (a.DebitAccountID, true), (a.CreditAccountID, false))
 WHERE a.GLTransactionID BETWEEN 1101 AND 1103 ORDER BY a.ARTransactionID, s.Debit DESC;
 INSERT INTO AppliedPayments (ARTransChargeID, ARTransPaymentID, Amount, PostingDate)
 SELECT c.ARTransactionID, p.ARTransactionID, 900, p.PostingDate FROM ARTransactions c JOIN ARTransactions p ON p.GLTransactionID = 1103 WHERE c.GLTransactionID = 1101;
+INSERT INTO InterestRunProcesses (ProcessName, Description, CreatedBy) VALUES ('Monthly interest', 'Interest on past-due assessments', 1);
+INSERT INTO LinkInterestProcessToInterestRunProcess (ProcessID, RunProcessID)
+SELECT p.ProcessID, r.RunProcessID FROM InterestProcesses p, InterestRunProcesses r WHERE p.ProcessName = 'Past-due interest' AND r.ProcessName = 'Monthly interest';

@@ -14,6 +14,7 @@ Public Class Issue32ReceivablesTests
         mDB = db
         Caliber.Globals.DT = mDB.Data
         Common_Objects.Globals.DT = mDB.Data
+        DataImport.Globals.DT = mDB.Data
         GetType(Delinquency.Delinquency).Assembly.GetType("Delinquency.Globals").GetField("_mDT", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, mDB.Data)
         SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
         Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
@@ -37,27 +38,31 @@ Public Class Issue32ReceivablesTests
     End Function
 
     ' Billing entry (frmBilling): a charge entered for two homes, once their association is picked
-    ' (which loads its owners, codes and accounts), is posted to both homes' ledgers.
+    ' (which loads its owners, codes and accounts), is posted to both homes' ledgers, in a batch of
+    ' its own (the batch number the posting asks for first; refused, it shows a message box).
     <Fact>
     Public Sub BillingEntry_OfTwoHomes_PostsACharge()
+        Dim batch As Integer, er As String = ""
+        Assert.True(BelteLin.Globals.GetNextBatchID(5, "Billing", Now, "", mDB.Data, batch, er), "no batch number: " & er)
         Caliber.Globals.gCore.LoadStubs()
-        Sta.Run(Sub()
-                    Using f As New Caliber.frmBilling(False, 600, 900, 0, 0)
-                        Invoke(f, "BuildSource")
-                        Dim er As String = ""
-                        Dim args As Object() = {1, er}
-                        Assert.True(CBool(Invoke(f, "LoadClientChildren", args)), CStr(args(1)))
-                        Dim master = CType(Member(f, "mDSClients"), DataSet).Tables("Master")
-                        For Each account In {2, 3}
-                            Dim r = master.NewRow()
-                            r("Client Name") = 1 : r("Account #") = account : r("Transaction Account") = 2 : r("Posting Code") = 2
-                            r("Posting Date") = New Date(2026, 2, 10) : r("Description") = "Pool key" : r("Amount") = 40D
-                            master.Rows.Add(r)
-                        Next
-                        Invoke(f, "PostEntriesGroupedThreaded")
-                    End Using
-                End Sub)
+        Sta.Run(AddressOf PostTwoHomes)
         Assert.Equal(2L, CLng(Scalar("SELECT count(*) FROM ARTransactions WHERE Description = 'Pool key' AND Amount = 40 AND UnitAccountID IN (2, 3)")))
+    End Sub
+
+    Private Sub PostTwoHomes()
+        Using f As New Caliber.frmBilling(False, 600, 900, 0, 0)
+            Invoke(f, "BuildSource")
+            Dim args As Object() = {1, ""}
+            Assert.True(CBool(Invoke(f, "LoadClientChildren", args)), CStr(args(1)))
+            Dim master = CType(Member(f, "mDSClients"), DataSet).Tables("Master")
+            For Each account In {2, 3}
+                Dim r = master.NewRow()
+                r("Client Name") = 1 : r("Account #") = account : r("Transaction Account") = 2 : r("Posting Code") = 2
+                r("Posting Date") = New Date(2026, 2, 10) : r("Description") = "Pool key" : r("Amount") = 40D
+                master.Rows.Add(r)
+            Next
+            Invoke(f, "PostEntriesGroupedThreaded")
+        End Using
     End Sub
 
     ' Statement layouts (FrmStatementLayout, Print Test Statement): the test page, made with no
@@ -111,4 +116,61 @@ Public Class Issue32ReceivablesTests
                 End Sub)
     End Sub
 
+    ' Next dues (frmNextDuesOptions, this client): every account of the association gets the dues
+    ' charged in the chosen window.
+    <Fact>
+    Public Sub NextDues_ForTheClient_UpdatesEachOfItsAccounts()
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmNextDuesOptions(Caliber.frmNextDuesOptions.DuesOptions.ThisClient, 0)
+                        CType(Member(f, "_dpStart"), Object).Value = New Date(2026, 1, 1)
+                        CType(Member(f, "_dpEnd"), Object).Value = New Date(2026, 1, 31)
+                        Invoke(f, "RunUpdateForClient", 1)
+                    End Using
+                End Sub)
+        Assert.Equal("150.00|150.00|175.00", CStr(Scalar("SELECT string_agg(round(NextDuesAmount, 2)::text, '|' ORDER BY UnitAccountID) FROM UnitAccounts WHERE ClientID = 1")))
+    End Sub
+
+    ' Coupon books of a new owner (CouponPrinting): a per-unit billing record of the home is billed
+    ' at the home's billing value, rounded as the record says.
+    <Fact>
+    Public Sub NewOwnerCoupons_BillAPerUnitRecordAtTheHomesValue()
+        Dim er As String = ""
+        Assert.True(mDB.Data.ExecuteSQL("UPDATE Units SET BillingValue = 2.5 WHERE UnitID = 2; UPDATE BillingRecords SET CalcType = -3, Amount = 61, Rounding = 1 WHERE BillingRecordID = 1", er), er)
+        Dim coupons As New ArrayList, first As Date, last As Date
+        Assert.True(New BelteLin.CouponPrinting().GetCouponsObjectsOrig(2, 1, New Date(2026, 1, 1), New Date(2026, 12, 31), first, last, coupons, False, er), er)
+        Assert.NotEmpty(coupons)
+        Assert.All(coupons.Cast(Of BelteLin.CouponObject)(), Sub(c) Assert.Equal(153D, c.Amount))
+    End Sub
+
+    ' Interest (frmMain, Run Interest Process): the sample process of Willow Creek charges interest
+    ' on the two homes whose January assessment is not paid in full (WCH-0002, WCH-0003).
+    <Fact>
+    Public Sub InterestRun_ChargesTheTwoHomesThatOwe()
+        Dim ds As New DataSet, er As String = ""
+        Dim processes As New ArrayList From {New Delinquency.InterestProcess(CInt(Scalar("SELECT ProcessID FROM InterestProcesses WHERE ClientID = 1")))}
+        Assert.True(New Caliber.DelinquencyProcessing(SharedObjects.Globals.gUsr).RunInterestProcess(processes, ds, New Date(2026, 3, 2), True, New Date(2000, 1, 1),
+                                                                                                    True, False, Nothing, New List(Of Integer) From {1}, er), er)
+        Assert.Equal({"WCH-0002", "WCH-0003"}, ds.Tables("Interest").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("AccountNumber"))).Distinct().OrderBy(Function(x) x).ToArray())
+    End Sub
+
+    ' Outgoing ACH (frmMain, AP > outgoing ACH file): a vendor payment by ACH from the operating
+    ' cash of Willow Creek (its PaymentGLAccountID, as SavePayment keeps it) is offered under the
+    ' association for the bank's file.
+    <Fact>
+    Public Sub OutgoingACH_OffersThePaymentFromTheBanksAccount()
+        Dim er As String = ""
+        Assert.True(mDB.Data.ExecuteSQL("INSERT INTO Payments (ClientID, PaymentGLAccountID, PaymentCCID, PayeeName, PayeeType, PayeeID, PaymentType, Amount, PaymentDate, CreatedBy) " &
+                                        "VALUES (1, 1, 1, 'Green Lawn Care', 14, 1, 7, 120, '2026-03-01', 1)", er), er)
+        Dim mds As New DataSet
+        Assert.True(mDB.Data.SelectFill("EXEC GetOutgoingACHClientsPerBank 1, " & AlmeVo.xNullFunctions.dNull(New Date(2026, 3, 31), 1), "Clients", mds, er), er)
+        Assert.True(mDB.Data.SelectFill("EXEC GetOutgoingACHClientItemsPerBank 1, " & AlmeVo.xNullFunctions.dNull(New Date(2026, 3, 31), 1), "Items", mds, er), er)
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmClientAndpaymentSelect(mds)
+                        Dim tree = CType(Member(f, "_tvMain"), DevExpress.XtraTreeList.TreeList)
+                        Dim client = Assert.Single(tree.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)())
+                        Assert.Equal("Willow Creek HOA", CStr(client.GetValue(0)))
+                        Assert.StartsWith("Green Lawn Care", CStr(Assert.Single(client.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)()).GetValue(0)))
+                    End Using
+                End Sub)
+    End Sub
 End Class
