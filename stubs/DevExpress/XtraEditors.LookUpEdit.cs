@@ -78,7 +78,7 @@ namespace DevExpress.XtraEditors.Controls
     public class LookUpColumnInfoCollection : CollectionBase
     {
         public LookUpColumnInfo this[int index] => (LookUpColumnInfo)List[index];
-        public LookUpColumnInfo this[string fieldName] => List.Cast<LookUpColumnInfo>().FirstOrDefault(c => c.FieldName == fieldName);
+        public LookUpColumnInfo this[string fieldName] => List.Cast<LookUpColumnInfo>().FirstOrDefault(c => string.Equals(c.FieldName, fieldName, StringComparison.OrdinalIgnoreCase));
         public int Add(LookUpColumnInfo column) => List.Add(column);
         public void AddRange(LookUpColumnInfo[] columns) { foreach (var c in columns) List.Add(c); }
     }
@@ -133,8 +133,25 @@ namespace DevExpress.XtraEditors.Repository
         {
             if (value == null || value is DBNull) return -1;
             var rows = Rows();
-            for (int i = 0; i < rows.Count; i++) if (Equals(ValueOf(rows[i]), value)) return i;
+            for (int i = 0; i < rows.Count; i++) if (SameKey(ValueOf(rows[i]), value)) return i;
             return -1;
+        }
+        /// <summary>A key matches a value of another type once the value is turned into the key's type ("9" and 9).</summary>
+        internal static bool SameKey(object key, object value)
+        {
+            if (Equals(key, value)) return true;
+            if (key == null || key is DBNull || value == null || value is DBNull || key.GetType() == value.GetType() || !(value is IConvertible)) return false;
+            try { return Equals(key, Convert.ChangeType(value, key.GetType(), System.Globalization.CultureInfo.InvariantCulture)); } catch { return false; }
+        }
+        /// <summary>The value of the row whose shown text is the text typed, or else begins with it (as auto-complete
+        /// fills it in); the text itself when none does.</summary>
+        internal object ParseDisplayText(string text)
+        {
+            if (text.Length == 0) return null;
+            var rows = Rows().Cast<object>().ToList();
+            var hit = rows.FirstOrDefault(r => string.Equals(DisplayOf(r), text, StringComparison.CurrentCultureIgnoreCase))
+                ?? rows.FirstOrDefault(r => DisplayOf(r).StartsWith(text, StringComparison.CurrentCultureIgnoreCase));
+            return hit == null ? text : ValueOf(hit);
         }
         /// <summary>One column per property of the data source's rows.</summary>
         public void PopulateColumns()
@@ -155,7 +172,7 @@ namespace DevExpress.XtraEditors.Repository
         public int GetDataSourceRowIndex(string fieldName, object value)
         {
             var rows = Rows();
-            for (int i = 0; i < rows.Count; i++) if (Equals(Field(rows[i], fieldName), value)) return i;
+            for (int i = 0; i < rows.Count; i++) if (SameKey(Field(rows[i], fieldName), value)) return i;
             return -1;
         }
         public object GetDataSourceValue(string fieldName, int rowIndex)

@@ -63,7 +63,7 @@ namespace DevExpress.XtraGrid.Views.Base
         internal void RaiseRowsLoaded()
         {
             if (RowLoaded == null) return;
-            for (int h = 0; h < RowCount; h++) RowLoaded(this, new RowEventArgs(h));
+            for (int h = 0; h < DataRowCount; h++) RowLoaded(this, new RowEventArgs(h));
         }
         internal bool RaiseRowDeleting(int rowHandle, object row)
         {

@@ -238,7 +238,10 @@ namespace DevExpress.XtraGrid.Views.Base
         /// <summary>Recomputes the shown rows: filter, then sort; keeps the focused data row where it can.</summary>
         internal void Rebuild(bool resetFocus)
         {
-            int prevFocusedSource = focused >= 0 && focused < rows.Count ? rows[focused] : -1;
+            if (newRow != null && (list.IndexOf(newRow) < 0 || newRow is DataRowView nd && !nd.IsNew)) { entered = newRow; newRow = null; }
+            bool onNewRow = focused == GridControl.NewItemRowHandle;
+            int prevFocusedSource = focused >= 0 && focused < rows.Count ? rows[focused] : onNewRow && entered != null ? list.IndexOf(entered) : -1;
+            entered = null;
             int prevCount = rows.Count;
             var selSources = selected.Where(h => h >= 0 && h < rows.Count).Select(h => rows[h]).ToList();
             rows.Clear();
@@ -248,6 +251,7 @@ namespace DevExpress.XtraGrid.Views.Base
             for (int i = 0; i < list.Count; i++)
             {
                 if (server != null) { rows.Add(i); continue; }
+                if (newRow != null && ReferenceEquals(list[i], newRow)) continue;
                 bool visible = filterRows == null || filterRows.Contains(RowKey(i));
                 if (CustomRowFilter != null)
                 {
@@ -263,6 +267,7 @@ namespace DevExpress.XtraGrid.Views.Base
             int newFocus = resetFocus || prevFocusedSource < 0 ? (rows.Count > 0 ? 0 : GridControl.InvalidRowHandle) : rows.IndexOf(prevFocusedSource);
             if (newFocus < 0 && rows.Count > 0) newFocus = Math.Min(Math.Max(focused, 0), rows.Count - 1);
             if (rows.Count == 0) newFocus = GridControl.InvalidRowHandle;
+            if (onNewRow && !resetFocus && prevFocusedSource < 0 && NewRowVisible) newFocus = GridControl.NewItemRowHandle;
             SyncGrid();
             int prev = focused;
             focused = newFocus;
@@ -351,12 +356,30 @@ namespace DevExpress.XtraGrid.Views.Base
         public void ClearColumnsFilter() => ActiveFilterString = "";
 
         // ---- rows and values ----
-        public int RowCount => rows.Count;
+        /// <summary>The rows shown, the new item row among them.</summary>
+        public int RowCount => rows.Count + (NewRowVisible ? 1 : 0);
         public int DataRowCount => rows.Count;
+        // ---- the new item row: the empty row after the rows, where the user types a new row ----
+        /// <summary>Whether the view shows the new item row (GridView: NewItemRowPosition; the row is shown last).</summary>
+        internal virtual bool NewItemRowShown => false;
+        bool NewRowVisible => NewItemRowShown || newRow != null;
+        internal object newRow; object entered; // the item typed into the new item row (in the list, not yet entered); the one just entered
+        int ListIndex(int rowHandle) => IsValidRowHandle(rowHandle) ? rows[rowHandle] : rowHandle == GridControl.NewItemRowHandle && newRow != null ? list.IndexOf(newRow) : -1;
+        /// <summary>The grid row that shows a row handle (the new item row: the last).</summary>
+        internal int GridRowOf(int rowHandle) => rowHandle == GridControl.NewItemRowHandle && NewRowVisible ? rows.Count : rowHandle;
+        internal int HandleOfGridRow(int index) => index == rows.Count && NewRowVisible ? GridControl.NewItemRowHandle : index;
+        /// <summary>Enters the row typed into the new item row into the data source; it becomes a row of the view.</summary>
+        void EndNewRow()
+        {
+            var item = newRow;
+            if (item == null) return;
+            if (item is IEditableObject eo) eo.EndEdit(); else if (list is ICancelAddNew ca) ca.EndNew(list.IndexOf(item));
+            if (newRow != null) { newRow = null; entered = item; Rebuild(false); }
+        }
         public bool IsValidRowHandle(int rowHandle) => rowHandle >= 0 && rowHandle < rows.Count;
         public bool IsDataRow(int rowHandle) => IsValidRowHandle(rowHandle);
         public bool IsNewItemRow(int rowHandle) => rowHandle == GridControl.NewItemRowHandle;
-        public int GetDataSourceRowIndex(int rowHandle) => IsValidRowHandle(rowHandle) ? rows[rowHandle] : -1;
+        public int GetDataSourceRowIndex(int rowHandle) => ListIndex(rowHandle);
         public int ViewRowHandleToDataSourceIndex(int rowHandle) => GetDataSourceRowIndex(rowHandle);
         ViewFilter viewFilter;
         /// <summary>The view's filter; its NonColumnFilter is the ActiveFilterString.</summary>
@@ -364,15 +387,15 @@ namespace DevExpress.XtraGrid.Views.Base
         public int GetRowHandle(int dataSourceIndex) { int h = rows.IndexOf(dataSourceIndex); return h < 0 ? GridControl.InvalidRowHandle : h; }
         public int GetVisibleIndex(int rowHandle) => IsValidRowHandle(rowHandle) ? rowHandle : -1;
         public int GetVisibleRowHandle(int visibleIndex) => IsValidRowHandle(visibleIndex) ? visibleIndex : GridControl.InvalidRowHandle;
-        public object GetRow(int rowHandle) => IsValidRowHandle(rowHandle) ? list[rows[rowHandle]] : null;
+        public object GetRow(int rowHandle) { int i = ListIndex(rowHandle); return i >= 0 ? list[i] : null; }
         public DataRow GetDataRow(int rowHandle) => (GetRow(rowHandle) as DataRowView)?.Row;
         public object GetFocusedRow() => GetRow(focused);
         public DataRow GetFocusedDataRow() => GetDataRow(focused);
-        public object GetRowCellValue(int rowHandle, GridColumn column) => IsValidRowHandle(rowHandle) ? GetListSourceRowCellValue(rows[rowHandle], column) : null;
+        public object GetRowCellValue(int rowHandle, GridColumn column) => ListIndex(rowHandle) >= 0 ? GetListSourceRowCellValue(ListIndex(rowHandle), column) : null;
         public object GetRowCellValue(int rowHandle, string fieldName) => GetRowCellValue(rowHandle, Columns.ColumnByFieldName(fieldName) ?? new GridColumn { FieldName = fieldName });
         public object GetFocusedRowCellValue(GridColumn column) => GetRowCellValue(focused, column);
         public object GetFocusedRowCellValue(string fieldName) => GetRowCellValue(focused, fieldName);
-        public string GetRowCellDisplayText(int rowHandle, GridColumn column) => IsValidRowHandle(rowHandle) ? GetListSourceDisplayText(rows[rowHandle], column) : "";
+        public string GetRowCellDisplayText(int rowHandle, GridColumn column) => ListIndex(rowHandle) >= 0 ? GetListSourceDisplayText(ListIndex(rowHandle), column) : "";
         public string GetRowCellDisplayText(int rowHandle, string fieldName) => GetRowCellDisplayText(rowHandle, Columns.ColumnByFieldName(fieldName));
         public string GetFocusedDisplayText() => FocusedColumn == null ? "" : GetRowCellDisplayText(focused, FocusedColumn);
         public object GetListSourceRowCellValue(int listSourceRowIndex, GridColumn column)
@@ -412,8 +435,8 @@ namespace DevExpress.XtraGrid.Views.Base
         /// <summary>Writes a cell of the data source and raises CellValueChanged.</summary>
         public void SetRowCellValue(int rowHandle, GridColumn column, object value)
         {
-            if (!IsValidRowHandle(rowHandle) || column == null) return;
-            object item = list[rows[rowHandle]];
+            if (ListIndex(rowHandle) < 0 || column == null) return;
+            object item = list[ListIndex(rowHandle)];
             if (item is DataRowView drv) drv.Row[column.FieldName] = value ?? DBNull.Value;
             else
             {
@@ -422,7 +445,7 @@ namespace DevExpress.XtraGrid.Views.Base
                 p.SetValue(item, value);
             }
             CellValueChanged?.Invoke(this, new CellValueChangedEventArgs(rowHandle, column, value));
-            RefreshRow(rowHandle);
+            RefreshRow(GridRowOf(rowHandle));
         }
         public void SetRowCellValue(int rowHandle, string fieldName, object value) => SetRowCellValue(rowHandle, Columns.ColumnByFieldName(fieldName), value);
         public void SetFocusedRowCellValue(GridColumn column, object value) => SetRowCellValue(focused, column, value);
@@ -439,12 +462,17 @@ namespace DevExpress.XtraGrid.Views.Base
             RaiseRowDeleted(rowHandle, item);
         }
         public void DeleteSelectedRows() { foreach (var h in GetSelectedRows().OrderByDescending(x => x)) DeleteRow(h); }
+        /// <summary>Starts a new row in the new item row and focuses it; it is entered when the focus leaves it or UpdateCurrentRow.</summary>
         public void AddNewRow()
         {
-            if (list is IBindingList bl && bl.AllowNew) bl.AddNew(); else return;
-            RefreshData();
-            FocusedRowHandle = rows.Count - 1;
-            InitNewRow?.Invoke(this, new Grid.InitNewRowEventArgs(focused));
+            EndNewRow();
+            if (!(list is IBindingList bl && bl.AllowNew)) return;
+            if (watched != null) watched.ListChanged -= OnListChanged; // the new row is not a row of the view until it is entered
+            try { newRow = bl.AddNew(); } finally { if (watched != null) watched.ListChanged += OnListChanged; }
+            Rebuild(false);
+            FocusedRowHandle = GridControl.NewItemRowHandle;
+            InitNewRow?.Invoke(this, new Grid.InitNewRowEventArgs(GridControl.NewItemRowHandle));
+            RefreshRow(rows.Count);
         }
 
         // ---- focus and selection ----
@@ -453,8 +481,9 @@ namespace DevExpress.XtraGrid.Views.Base
             get => focused;
             set
             {
-                if (value != GridControl.InvalidRowHandle && !IsValidRowHandle(value)) value = rows.Count > 0 ? Math.Max(0, Math.Min(value, rows.Count - 1)) : GridControl.InvalidRowHandle;
+                if (value != GridControl.InvalidRowHandle && !IsValidRowHandle(value) && !(value == GridControl.NewItemRowHandle && NewRowVisible)) value = rows.Count > 0 ? Math.Max(0, Math.Min(value, rows.Count - 1)) : GridControl.InvalidRowHandle;
                 if (value == focused) return;
+                if (newRow != null && focused == GridControl.NewItemRowHandle) { int source = value >= 0 && value < rows.Count ? rows[value] : -1; EndNewRow(); if (source >= 0) value = rows.IndexOf(source); if (value == focused) return; }
                 int prev = focused;
                 focused = value;
                 if (!OptionsSelection.MultiSelect) { selected.Clear(); if (value >= 0) selected.Add(value); }
@@ -533,7 +562,8 @@ namespace DevExpress.XtraGrid.Views.Base
             if (g.Rows[rowHandle].Displayed) return;
             try { g.FirstDisplayedScrollingRowIndex = rowHandle; } catch (InvalidOperationException) { }
         }
-        public bool PostEditor() { GridControl?.Grid.EndEdit(); return true; }
+        internal bool pushing;
+        public bool PostEditor() { if (!pushing) GridControl?.Grid.EndEdit(); return true; }
         public void CloseEditor() { if (GridControl != null && GridControl.Grid.IsCurrentCellInEditMode) { GridControl.Grid.EndEdit(); HiddenEditor?.Invoke(this, EventArgs.Empty); } }
         public void HideEditor() => CloseEditor();
         public void ShowEditor()
@@ -541,7 +571,7 @@ namespace DevExpress.XtraGrid.Views.Base
             var c = new CancelEventArgs(); ShowingEditor?.Invoke(this, c);
             if (!c.Cancel && GridControl != null && Editable) { GridControl.Grid.ReadOnly = false; GridControl.Grid.BeginEdit(true); ShownEditor?.Invoke(this, EventArgs.Empty); }
         }
-        public bool UpdateCurrentRow() { PostEditor(); return true; }
+        public bool UpdateCurrentRow() { PostEditor(); EndNewRow(); return true; }
         public bool IsEditing => GridControl != null && GridControl.Grid.IsCurrentCellInEditMode;
         /// <summary>The editor open in the focused cell (the grid's editing control), Nothing when no cell is being edited.</summary>
         public object ActiveEditor => IsEditing ? GridControl.Grid.EditingControl : null;
@@ -578,7 +608,7 @@ namespace DevExpress.XtraGrid.Views.Base
                     if (c.AppearanceCell.Options.UseBackColor) dc.DefaultCellStyle.BackColor = c.AppearanceCell.BackColor;
                     if (c.AppearanceCell.Options.UseForeColor) dc.DefaultCellStyle.ForeColor = c.AppearanceCell.ForeColor;
                 }
-                g.RowCount = vis.Count > 0 ? rows.Count : 0; // a grid with no column holds no row
+                g.RowCount = vis.Count > 0 ? RowCount : 0; // a grid with no column holds no row
                 ApplyOptions(g);
                 ShowSelection();
                 g.Invalidate();
@@ -597,10 +627,11 @@ namespace DevExpress.XtraGrid.Views.Base
             syncing = true;
             try
             {
-                if (focused >= 0 && focused < g.RowCount && g.Columns.Count > 0)
+                int at = GridRowOf(focused);
+                if (at >= 0 && at < g.RowCount && g.Columns.Count > 0)
                 {
                     int col = g.CurrentCell != null ? g.CurrentCell.ColumnIndex : g.Columns.Cast<DataGridViewColumn>().First(c => c.Visible).Index;
-                    if (g.CurrentCell == null || g.CurrentCell.RowIndex != focused) g.CurrentCell = g.Rows[focused].Cells[col];
+                    if (g.CurrentCell == null || g.CurrentCell.RowIndex != at) g.CurrentCell = g.Rows[at].Cells[col];
                 }
                 ShowSelection();
             }
@@ -618,7 +649,7 @@ namespace DevExpress.XtraGrid.Views.Base
             }
             finally { syncing = was; }
         }
-        internal void UserFocus(int rowHandle) { if (!syncing) FocusedRowHandle = rowHandle; }
+        internal void UserFocus(int gridRow) { if (!syncing) FocusedRowHandle = HandleOfGridRow(gridRow); }
         internal void UserSelection(IEnumerable<int> handles)
         {
             if (syncing) return;
@@ -1052,6 +1083,7 @@ namespace DevExpress.XtraGrid.Views.Grid
         public int FixedLineWidth { get; set; } = 2;
         public Form CustomizationForm { get; private set; }
         public int GroupCount => 0;
+        internal override bool NewItemRowShown => OptionsView.NewItemRowPosition != NewItemRowPosition.None && Editable && OptionsBehavior.AllowAddRows != DefaultBoolean.False && list is IBindingList b && b.AllowNew;
         public string PreviewFieldName { get; set; }
         public event RowClickEventHandler RowClick;
         public event RowCellClickEventHandler RowCellClick;
@@ -1165,21 +1197,26 @@ namespace DevExpress.XtraGrid.Views.Grid
             g.CellValueNeeded += (s, e) =>
             {
                 if (e.RowIndex >= RowCount || !(g.Columns[e.ColumnIndex].Tag is GridColumn c)) return;
-                e.Value = g.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn ? ToBool(GetRowCellValue(e.RowIndex, c)) : (object)GetRowCellDisplayText(e.RowIndex, c);
+                int h = HandleOfGridRow(e.RowIndex);
+                e.Value = g.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn ? ToBool(GetRowCellValue(h, c)) : (object)GetRowCellDisplayText(h, c);
             };
             g.CellValuePushed += (s, e) =>
             {
                 if (e.RowIndex >= RowCount || !(g.Columns[e.ColumnIndex].Tag is GridColumn c)) return;
                 object v = e.Value;
                 var t = c.ColumnType;
+                if (c.ColumnEdit is RepositoryItemLookUpEdit lk && v is string typed) v = lk.ParseDisplayText(typed);
                 if (v is string str && t != typeof(string) && t != typeof(object)) { try { v = str.Length == 0 ? null : Convert.ChangeType(str, t, CultureInfo.CurrentCulture); } catch { return; } }
                 if (!RaiseValidatingEditor(ref v)) return;
-                SetRowCellValue(e.RowIndex, c, v);
+                int h = HandleOfGridRow(e.RowIndex);
+                if (h == GridControl.NewItemRowHandle && newRow == null) AddNewRow();
+                pushing = true; // the editor's value is being posted: a PostEditor from a handler has nothing more to post
+                try { SetRowCellValue(h, c, v); } finally { pushing = false; }
             };
-            g.RowValidating += (s, e) => { if (e.RowIndex < RowCount && !syncing && !RaiseLeavingRow(e.RowIndex)) e.Cancel = true; };
+            g.RowValidating += (s, e) => { if (e.RowIndex < rows.Count && !syncing && !RaiseLeavingRow(e.RowIndex)) e.Cancel = true; };
             g.CellBeginEdit += (s, e) =>
             {
-                if (CustomRowCellEdit == null || e.RowIndex >= RowCount || !(g.Columns[e.ColumnIndex].Tag is GridColumn c)) return;
+                if (CustomRowCellEdit == null || e.RowIndex >= rows.Count || !(g.Columns[e.ColumnIndex].Tag is GridColumn c)) return;
                 var a = new CustomRowCellEditEventArgs(e.RowIndex, c, c.ColumnEdit);
                 CustomRowCellEdit(this, a);
                 ActiveCellEdit = a.RepositoryItem;
@@ -1247,7 +1284,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             };
             g.RowPrePaint += (s, e) =>
             {
-                if (RowStyle == null || e.RowIndex >= RowCount) return;
+                if (RowStyle == null || e.RowIndex >= rows.Count) return;
                 var a = new AppearanceObject { BackColor = g.DefaultCellStyle.BackColor, ForeColor = g.DefaultCellStyle.ForeColor, Font = g.Font };
                 var rs = new RowStyleEventArgs(e.RowIndex, a, IsRowSelected(e.RowIndex) ? GridRowCellState.Selected : GridRowCellState.Default);
                 RowStyle(this, rs);
@@ -1258,7 +1295,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             };
             g.CellPainting += (s, e) =>
             {
-                if (e.ColumnIndex < 0 && e.RowIndex >= 0 && e.RowIndex < RowCount && CustomDrawRowIndicator != null)
+                if (e.ColumnIndex < 0 && e.RowIndex >= 0 && e.RowIndex < rows.Count && CustomDrawRowIndicator != null)
                 {
                     var ia = new RowIndicatorCustomDrawEventArgs(new GraphicsCache(e.Graphics), e.CellBounds,
                         new AppearanceObject { BackColor = e.CellStyle.BackColor, ForeColor = e.CellStyle.ForeColor, Font = e.CellStyle.Font }, e.RowIndex);
@@ -1277,7 +1314,7 @@ namespace DevExpress.XtraGrid.Views.Grid
                     e.Handled = ha.Handled;
                     return;
                 }
-                if (e.ColumnIndex < 0 || e.RowIndex >= RowCount || !(g.Columns[e.ColumnIndex].Tag is GridColumn col)) return;
+                if (e.ColumnIndex < 0 || e.RowIndex >= rows.Count || !(g.Columns[e.ColumnIndex].Tag is GridColumn col)) return;
                 var app = new AppearanceObject { BackColor = e.CellStyle.BackColor, ForeColor = e.CellStyle.ForeColor, Font = e.CellStyle.Font };
                 var cs = new RowCellStyleEventArgs(e.RowIndex, col, app);
                 ApplyFormatRules(e.RowIndex, col, app);
@@ -1291,7 +1328,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             };
             g.RowHeightInfoNeeded += (s, e) =>
             {
-                if (CalcRowHeight == null || e.RowIndex >= RowCount) return;
+                if (CalcRowHeight == null || e.RowIndex >= rows.Count) return;
                 var a = new RowHeightEventArgs(e.RowIndex, e.Height);
                 CalcRowHeight(this, a);
                 e.Height = Math.Max(a.RowHeight, 2);

@@ -66,11 +66,14 @@ namespace DevExpress.XtraTreeList
         public bool ShowIndicator { get; set; } = true;
         public bool ShowHorzLines { get; set; } = true;
         public bool ShowVertLines { get; set; } = true;
-        public bool ShowCheckBoxes { get; set; }
+        /// <summary>Shows a check box beside each node (so does CheckBoxStyle Check or Radio).</summary>
+        public bool ShowCheckBoxes { get => showChecks; set { showChecks = value; Owner?.SetChecks(value || checkStyle != DefaultNodeCheckBoxStyle.Default); } }
+        bool showChecks;
         public bool ShowRoot { get; set; } = true;
         public bool EnableAppearanceOddRow { get; set; }
         public ShowFilterPanelMode ShowFilterPanelMode { get; set; }
-        public DefaultNodeCheckBoxStyle CheckBoxStyle { get; set; }
+        public DefaultNodeCheckBoxStyle CheckBoxStyle { get => checkStyle; set { checkStyle = value; ShowCheckBoxes = showChecks; } }
+        DefaultNodeCheckBoxStyle checkStyle;
         internal TreeList Owner;
         bool showButtons = true;
         /// <summary>The expand/collapse buttons beside nodes that have children.</summary>
@@ -253,7 +256,13 @@ namespace DevExpress.XtraTreeList
                     CheckBoxRenderer.DrawCheckBox(e.Graphics, new Point(box.Left + 1, box.Top + (box.Height - 13) / 2), n.Checked ? System.Windows.Forms.VisualStyles.CheckBoxState.CheckedDisabled : System.Windows.Forms.VisualStyles.CheckBoxState.UncheckedDisabled);
             };
             View.AfterCollapse += (s, e) => { if (e.Node.Tag is TreeListNode n) { n.expanded = false; AfterCollapse?.Invoke(this, new NodeEventArgs(n)); } };
-            View.AfterCheck += (s, e) => { if (!syncing && e.Node.Tag is TreeListNode n) { bool changed = n.check != e.Node.Checked; n.check = e.Node.Checked; AfterCheckNode?.Invoke(this, new NodeEventArgs(n)); if (changed) RaiseNodeChanged(n); if (changed) CheckChildren(n); } };
+            View.AfterCheck += (s, e) =>
+            {   // a box ticked by the user: NodeChanged CheckedState, then User1 (a change the user made), then AfterCheckNode
+                if (syncing || !(e.Node.Tag is TreeListNode n)) return;
+                bool changed = n.check != e.Node.Checked; n.check = e.Node.Checked;
+                if (changed) { RaiseNodeChanged(n); if (e.Action != TreeViewAction.Unknown) NodeChanged?.Invoke(this, new NodeChangedEventArgs(n, NodeChangeTypeEnum.User1)); CheckChildren(n); }
+                AfterCheckNode?.Invoke(this, new NodeEventArgs(n));
+            };
             View.NodeMouseClick += (s, e) => OnClick(new MouseEventArgs(e.Button, e.Clicks, e.X, e.Y, e.Delta));
             View.NodeMouseDoubleClick += (s, e) => OnDoubleClick(new MouseEventArgs(e.Button, e.Clicks, e.X, e.Y, e.Delta));
             View.MouseDown += (s, e) => OnMouseDown(e);
@@ -536,7 +545,7 @@ namespace DevExpress.XtraTreeList.Nodes
         public bool Selected
         {
             get => TreeList?.Selection.Contains(this) ?? false;
-            set { var t = TreeList; if (t == null) return; if (value) t.Selection.Add(this); else t.Selection.Remove(this); }
+            set { var t = TreeList; if (t == null) return; if (value) t.Selection.Add(this); else t.Selection.Remove(this); if (value && !t.OptionsSelection.MultiSelect) t.FocusedNode = this; }
         }
         public bool Focused => TreeList?.FocusedNode == this;
         public TreeListNode FirstNode => Nodes.FirstNode;
