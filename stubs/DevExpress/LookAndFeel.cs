@@ -80,7 +80,13 @@ namespace DevExpress.Skins
             get { if (!elements.TryGetValue(name, out var e)) elements[name] = e = new SkinElement(name); return e; }
         }
         public SkinProperties Properties { get; } = new SkinProperties();
-        public SkinProperties Colors { get; } = new SkinProperties();
+        public SkinColors Colors { get; } = new SkinColors();
+    }
+
+    /// <summary>The skin's named colours: the system colour of that name (Highlight, HighlightText, Window ...).</summary>
+    public class SkinColors
+    {
+        public Color this[string name] => Enum.TryParse(name, true, out KnownColor k) ? Color.FromKnownColor(k) : Color.Empty;
     }
 
     public static class GridSkins

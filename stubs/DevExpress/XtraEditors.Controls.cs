@@ -191,7 +191,8 @@ namespace DevExpress.XtraEditors.Controls
         public void AddRange(object[] items) { foreach (var i in items) List.Add(i); }
         public void AddRange(System.Collections.ICollection items) { foreach (var i in items) List.Add(i); }
         public void Insert(int index, object item) => List.Insert(index, item);
-        public void Remove(object item) => List.Remove(item);
+        /// <summary>Removes the item; an item not in the list is ignored.</summary>
+        public void Remove(object item) { if (List.Contains(item)) List.Remove(item); }
         public int IndexOf(object item) => List.IndexOf(item);
         public bool Contains(object item) => List.Contains(item);
         public void BeginUpdate() { }
@@ -228,7 +229,7 @@ namespace DevExpress.XtraEditors.Controls
     }
 
     /// <summary>A month calendar built on the WinForms MonthCalendar. A click on the today link selects today
-    /// and raises TodayClick; a selection change raises SelectionChanged and DateTimeChanged.</summary>
+    /// and raises TodayClick; a selection change sets EditValue and raises SelectionChanged and DateTimeChanged.</summary>
     public class CalendarControl : MonthCalendar
     {
         object editValue;
@@ -248,7 +249,10 @@ namespace DevExpress.XtraEditors.Controls
             if (value < MinDate) value = MinDate;
             if (value > MaxDate) value = MaxDate;
             SetDate(value);
+            TakeSelection();
         }
+        /// <summary>EditValue follows the selected date.</summary>
+        void TakeSelection() { if (!(editValue is DateTime d && d.Date == SelectionStart.Date)) EditValue = SelectionStart.Date; }
         public object EditValue
         {
             get => editValue;
@@ -280,6 +284,7 @@ namespace DevExpress.XtraEditors.Controls
         protected override void OnDateChanged(DateRangeEventArgs drevent)
         {
             base.OnDateChanged(drevent);
+            TakeSelection();
             SelectionChanged?.Invoke(this, EventArgs.Empty);
             DateTimeChanged?.Invoke(this, EventArgs.Empty);
         }

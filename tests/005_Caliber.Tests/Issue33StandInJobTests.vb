@@ -154,4 +154,27 @@ Public Class Issue33StandInJobTests
                 End Sub)
     End Sub
 
+    ' Batch viewer, reversing a transaction: the date dialog it opens for the reversal (frmSelectDate)
+    ' gives the day the user picks on its calendar; the viewer paints its focused row in the skin's
+    ' highlight colours.
+    <Fact>
+    Public Sub BatchViewer_ReversalDate_IsTheDayPickedOnTheCalendar_AndTheFocusedRowIsHighlighted()
+        Sta.Run(Sub()
+                    Using f As New SharedObjects.frmSelectDate(True, #1/1/1900#, 0)
+                        f.Show()
+                        CType(Member(f, "mcMain"), MonthCalendar).SetDate(#3/10/2026#)
+                        GetType(SharedObjects.frmSelectDate).GetMethod("btnSave_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
+                        Assert.Equal(DialogResult.OK, f.DialogResult)
+                        Assert.Equal(#3/10/2026#, f.SelectedDate)
+                    End Using
+                    Using bv As New Caliber.frmBatchViewer(False)
+                        Dim view = CType(Member(bv, "gvMain"), DevExpress.XtraGrid.Views.Grid.GridView)
+                        Dim look As New DevExpress.Utils.AppearanceObject
+                        GetType(Caliber.frmBatchViewer).GetMethod("gvMain_RowStyle", Any).Invoke(bv, {view, New DevExpress.XtraGrid.Views.Grid.RowStyleEventArgs(view.FocusedRowHandle, look, DevExpress.XtraGrid.Views.Grid.GridRowCellState.Focused)})
+                        Assert.Equal(Drawing.SystemColors.Highlight, look.BackColor)
+                        Assert.Equal(Drawing.SystemColors.HighlightText, look.ForeColor)
+                    End Using
+                End Sub)
+    End Sub
+
 End Class
