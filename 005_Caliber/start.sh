@@ -11,6 +11,9 @@ if [ ! -f "$key/values.xml" ]; then
   printf '<values>\n<value name="Install"\ntype="int">1</value>\n</values>\n' > "$key/values.xml"
 fi
 eval "$(bash db/setup.sh sample)"
+# Every outside service the program calls is on this machine (the README's settings table).
+export SENDGRID_HOST="${SENDGRID_HOST:-http://localhost:5090}" CALIBER_HOADTS_URL="${CALIBER_HOADTS_URL:-http://localhost/hoadts/HOADTS.asmx}" \
+  CALIBER_ALLIANCE_API_URL="${CALIBER_ALLIANCE_API_URL:-http://localhost/alliance/}"
 # The update check at each start reads update-urls.json (UpdateUrls.FilePath: Caliber/update-urls.json in
 # the user's application data, $XDG_CONFIG_HOME or ~/.config under Mono). Where the user has none, it gets
 # the address of a feed file on this machine (the updater's XML appcast) that names the running version,
