@@ -1,5 +1,6 @@
 // Stand-in for the PayLease payment gateway client: a plain gateway that keeps the properties, residents
 // and transactions it is given in memory (no host is called). Only the members the project's files call.
+// It accepts only the credentials the setting CALIBER_PAYLEASE_CREDENTIALS names ("username:password").
 using System;
 using System.Collections.Generic;
 using System.Data;
@@ -14,11 +15,15 @@ namespace PayLease
         private const string Valid = "VALID";
         private readonly Dictionary<string, Property> _properties = new Dictionary<string, Property>(StringComparer.OrdinalIgnoreCase);
         private readonly Dictionary<string, Resident> _residents = new Dictionary<string, Resident>(StringComparer.OrdinalIgnoreCase);
+        private readonly List<Transaction> _transactions = new List<Transaction>();
 
         public bool CheckCredentials(ref string code, ref string eMsg)
         {
-            code = Valid;
-            return true;
+            string[] named = (Environment.GetEnvironmentVariable("CALIBER_PAYLEASE_CREDENTIALS") ?? "").Split(new[] { ':' }, 2);
+            bool ok = named.Length == 2 && named[0] != "" && named[1] != "";
+            code = ok ? Valid : "INVALID";
+            eMsg = ok ? "" : "No PayLease credentials are set (CALIBER_PAYLEASE_CREDENTIALS).";
+            return ok;
         }
 
         public bool GetProperties(string pmid, string propertyId, bool includePaymentFields, bool includeResidents, ref List<Property> properties, ref string eMsg)
@@ -74,8 +79,7 @@ namespace PayLease
 
         public bool GetResidentTransactionHistory(string secondaryResidentId, ref List<Transaction> transactions, ref string eMsg)
         {
-            // No payments pass through this gateway, so no resident has any history.
-            transactions = new List<Transaction>();
+            transactions = _transactions.Where(t => string.Equals(t.SecondaryResidentID, secondaryResidentId, StringComparison.OrdinalIgnoreCase)).ToList();
             return true;
         }
     }
