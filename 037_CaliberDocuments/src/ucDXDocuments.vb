@@ -785,6 +785,7 @@ Public Class ucDXDocuments
                     d.AddedBy = _User.FirstName & " " & _User.LastName
                     d.DocTitle = fname
                     d.DocPath = tmppath
+                    d.Bin = tmpfs.ToArray()
                     d.Extension = fname.Substring(fname.LastIndexOf(".") + 1)
                     d.State = Enums.ObjectStates.Added
                     d.ItemID = _ItemID

@@ -139,4 +139,28 @@ Public Class Issue34JobTests
         Dim p = Common_Objects.CommonFunctions.GetIntegrationPartner(3, mDB.Data, Nothing)
         Assert.Equal("Task Agent|http://localhost/taskagent|agent.maria|Rooftop-7", p.CompanyName & "|" & p.BaseUrl & "|" & p.ClientId & "|" & p.ClientSecret)
     End Sub
+
+    ' E-mail drop onto a note's documents (ucDXDocuments): the dropped file is saved with the note as a document
+    ' that holds its content.
+    <Fact>
+    Public Sub EmailDroppedOnANotesDocuments_IsSavedWithItsContent()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "issue34-" & Guid.NewGuid().ToString("N").Substring(0, 6) & ".eml")
+        IO.File.WriteAllText(file, "Subject: Gate" & vbCrLf & vbCrLf & "The gate is broken.")
+        Dim docs As New List(Of CommonClasses.Document), er As String = ""
+        Sta.Run(Sub()
+                    Using host As New Form(), uc As New CaliberDocuments.ucDXDocuments()
+                        host.Controls.Add(uc)
+                        host.Show()
+                        uc.LoadControl(docs, 1, AlmeVo.Enums.ObjectTypes.Note, 0, False, AlmeVo.Enums.NoteTypes.Violation, SharedObjects.Globals.gUsr)
+                        Dim data As New DataObject(DataFormats.FileDrop, New String() {file})
+                        Invoke(uc, "gcMain_DragDrop", Nothing, New DragEventArgs(data, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+                    End Using
+                End Sub)
+        Dim doc = docs.Single()
+        doc.ItemID = 1
+        Assert.True(doc.Save(New CaliberData.ConnectionParameters(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, SharedObjects.Globals.gUsr), er), er)
+        Dim n As Integer
+        Assert.True(mDB.Data.SelectScalarInteger("SELECT length(DocBlob) FROM Documents WHERE DocumentID = " & doc.ID, n, er), er)
+        Assert.Equal(IO.File.ReadAllBytes(file).Length, n)
+    End Sub
 End Class
