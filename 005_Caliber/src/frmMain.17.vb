@@ -260,6 +260,7 @@ Partial Public Class frmMain
                 Dim fs As System.IO.FileStream = System.IO.File.Create(d.DocPath)
                 omo.FileStream.WriteTo(fs)
                 fs.Close()
+                d.Bin = omo.FileStream.ToArray()
                 d.Save(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr), e)
               End If
             Next

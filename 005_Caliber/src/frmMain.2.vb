@@ -320,7 +320,12 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    'Email Drag Drop
+    'Email Drag Drop: a drop is taken when it is over the e-mail drop button (pbEmailDrop)
+    Private Sub frmMain_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragOver
+        DragTargetItem = If(pbEmailDrop.Links.Cast(Of DevExpress.XtraBars.BarItemLink)().Any(Function(l) l.ScreenBounds.Contains(e.X, e.Y)), pbEmailDrop, Nothing)
+        e.Effect = If(DragTargetItem Is Nothing, DragDropEffects.None, DragDropEffects.Copy)
+    End Sub
+
     Private Sub frmMain_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragDrop
 
         Dim mList As New List(Of Common_Objects.OutlookMailObject)
