@@ -663,3 +663,24 @@ VALUES (1, 1, 0, 'Annual meeting set for March', '2026-01-20', false, false, 1, 
 INSERT INTO Insurance (Name, RefType, RefID, InsuranceCompany, PolicyNumber, BeginDate, ExpirationDate, Amount, Deductible, InsuranceTypeID)
 VALUES ('General liability', 14, 1, 'Cascade Mutual', 'GL-55012', '2025-07-01', '2027-06-30', 1000000, 1000, 1),
        ('Master policy', 1, 1, 'Northwest Casualty', 'MP-2210', '2025-03-01', '2026-02-28', 5000000, 5000, 1);
+-- The dashboard charts (LoadSummarized*): a violation letter process with its stages, three violations of Willow Creek HOA
+-- (open, monitored, closed), a delinquency process with two stages and two open delinquencies, an architectural request
+-- approved this month and an invoice received this week.
+INSERT INTO NotificationProcesses (ProcessName, ProcessType, IsDefaultProcess) VALUES ('Courtesy letters', 0, true);
+INSERT INTO NotificationStages (ProcessID, SendLetter, FollowUpDays, DisplayOrder)
+SELECT p.ProcessID, true, d, o FROM NotificationProcesses p, (VALUES (14, 1), (30, 2)) s(d, o) WHERE p.ProcessName = 'Courtesy letters';
+INSERT INTO Violations (ClientID, GroupID, UnitID, UnitAccountID, ViolationDate, ViolationNumber, KBCatID, KBItemID, InspectorID, Status, Description)
+VALUES (1, 1, 1, 1, LOCALTIMESTAMP::date - 3, 'V-2001', 1, 1, 1, 0, 'Grass over six inches'),
+       (1, 1, 2, 2, LOCALTIMESTAMP::date - 20, 'V-2002', 1, 2, 1, 2, 'Dead tree in the front yard'),
+       (1, 1, 3, 3, LOCALTIMESTAMP::date - 60, 'V-2003', 1, 1, 2, 1, 'Grass over six inches');
+INSERT INTO DelinquencyProcesses (ProcessName, ProcessType) VALUES ('Standard collections', 1);
+INSERT INTO DelinquencyStages (ProcessID, StageName, StageCode, DisplayOrder)
+SELECT p.ProcessID, n, c, o FROM DelinquencyProcesses p, (VALUES ('Reminder letter', 'REM', 1), ('Final notice', 'FIN', 2)) s(n, c, o)
+WHERE p.ProcessName = 'Standard collections';
+INSERT INTO Delinquencies (ProcessID, StageID, ClientID, GroupID, UnitID, UnitAccountID, DelinquencyDate, Closed)
+SELECT s.ProcessID, s.StageID, 1, 1, u, u, LOCALTIMESTAMP::date - 15, 0 FROM DelinquencyStages s, (VALUES (2, 'REM'), (3, 'FIN')) x(u, c)
+WHERE s.StageCode = x.c;
+INSERT INTO ArchitecturalItems (ClientID, GroupID, UnitID, TAcctID, ProcessStartDate, Status, RequestTypeID, PrimaryStatus, CreatedByType, CreatedBy, ModifiedBy)
+SELECT 1, 1, 2, 0, LOCALTIMESTAMP::date - 5, 0, t.ID, -2, 1, 1, 1 FROM ArchitecturalTypes t WHERE t.ArchitecturalType = 'Fence';
+INSERT INTO Invoices (ClientID, PayeeType, PayeeID, InvoiceNumber, InvoiceDate, DueDate, PostingDate, Amount, APGLAccountID, PaymentTypeID, Received, ReceivedDate, CreatedBy)
+VALUES (1, 14, 2, 'BS-3001', LOCALTIMESTAMP::date - 2, LOCALTIMESTAMP::date + 28, LOCALTIMESTAMP::date - 2, 180, 4, 1, true, LOCALTIMESTAMP::date - 1, 1);

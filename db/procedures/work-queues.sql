@@ -2468,3 +2468,81 @@ CREATE OR REPLACE FUNCTION GetProblemNotes(p_ProblemID integer) RETURNS text LAN
   SELECT string_agg(to_char(n.NoteDate, 'MM/DD/YYYY') || ': ' || n.Note, E'\n' ORDER BY n.NoteDate, n.NoteID)
   FROM Notes n WHERE n.RefType = 6 AND n.RefID = $1 AND NOT n.IsDeleted
 $$;
+
+-- Dashboard charts (ucCharts): whether an item of an association (and group, home) lies in the dashboard's level (@RefType 3 a
+-- home, 2 a group, 1 an association, 0 a division, -1 the whole company) and its association is shown (active, or inactive
+-- ones shown).
+CREATE OR REPLACE FUNCTION summarized_inscope(p_ClientID integer, p_GroupID integer, p_UnitID integer, p_RefID integer, p_RefType integer,
+  p_ShowInactiveClients boolean) RETURNS boolean LANGUAGE sql STABLE AS $$
+  SELECT EXISTS (SELECT 1 FROM Clients c WHERE c.ClientID = $1 AND NOT c.IsDeleted AND (coalesce($6, false) OR NOT c.InActive)
+    AND CASE $5 WHEN 3 THEN $3 = $4 WHEN 2 THEN $2 = $4 WHEN 1 THEN $1 = $4 WHEN 0 THEN c.DivisionID = $4 ELSE true END)
+$$;
+
+-- ucCharts: "[LoadSummarizedViolations]" @RefID, @RefType, @UserID, @ShowInactiveClients -> the level's violations that are not
+-- closed, counted by the viewer's status (StatusText: Open, Past Due, Monitored, Request), with the slice's colour (ARGB).
+CREATE OR REPLACE FUNCTION LoadSummarizedViolations(p_RefID integer, p_RefType integer, p_UserID integer, p_ShowInactiveClients boolean)
+RETURNS TABLE (StatusText varchar, StatusCount integer, StatusColor integer) LANGUAGE sql STABLE AS $$
+  SELECT s.t, count(*)::integer, CASE s.t WHEN 'Open' THEN -16744448 WHEN 'Past Due' THEN -65536 WHEN 'Monitored' THEN -23296 ELSE -16776961 END
+  FROM ViolationViewerRow r CROSS JOIN LATERAL (SELECT CASE WHEN r.Status = 3 THEN 'Request' ELSE r.StatusText END::varchar AS t) s
+  WHERE NOT coalesce(r.IsDeleted, false) AND r.Status <> 1 AND summarized_inscope(r.ClientID, r.GroupID, r.UnitID, $1, $2, $4)
+  GROUP BY s.t ORDER BY s.t
+$$;
+
+-- ucCharts: "[LoadSummarizedProblems]" @RefID, @RefType, @UserID, @ShowInactiveClients -> the level's work orders that are not
+-- closed, counted by the maintenance viewer's status (Open, Past Due, Monitored, Service Request), with the slice's colour.
+CREATE OR REPLACE FUNCTION LoadSummarizedProblems(p_RefID integer, p_RefType integer, p_UserID integer, p_ShowInactiveClients boolean)
+RETURNS TABLE (StatusText varchar, StatusCount integer, StatusColor integer) LANGUAGE sql STABLE AS $$
+  SELECT r.StatusText, count(*)::integer, CASE r.StatusText WHEN 'Open' THEN -16744448 WHEN 'Past Due' THEN -65536 WHEN 'Monitored' THEN -23296 ELSE -16776961 END
+  FROM ProblemViewerRow r
+  WHERE NOT r.IsDeleted AND r.Status IN (0, 2, 3) AND summarized_inscope(r.ClientID, r.GroupID, r.UnitID, $1, $2, $4)
+  GROUP BY r.StatusText ORDER BY r.StatusText
+$$;
+
+-- ucCharts: "[LoadSummarizedArchitecturalItems]" @RefID, @RefType, @UserID, @Days, @ShowInactiveClients -> the level's requests
+-- started in the last @Days, counted as In Process, Approved or Rejected (PrimaryStatus -1, -2, -3), with the slice's colour.
+CREATE OR REPLACE FUNCTION LoadSummarizedArchitecturalItems(p_RefID integer, p_RefType integer, p_UserID integer, p_Days integer,
+  p_ShowInactiveClients boolean)
+RETURNS TABLE (StatusText varchar, StatusCount integer, StatusColor integer) LANGUAGE sql STABLE AS $$
+  SELECT s.t, count(*)::integer, CASE s.t WHEN 'Approved' THEN -16744448 WHEN 'Rejected' THEN -65536 ELSE -16776961 END
+  FROM ArchitecturalItems a CROSS JOIN LATERAL (SELECT CASE a.PrimaryStatus WHEN -2 THEN 'Approved' WHEN -3 THEN 'Rejected' ELSE 'In Process' END::varchar AS t) s
+  WHERE NOT a.IsDeleted AND a.ProcessStartDate >= LOCALTIMESTAMP - make_interval(days => coalesce($4, 180))
+    AND summarized_inscope(a.ClientID, a.GroupID, a.UnitID, $1, $2, $5)
+  GROUP BY s.t ORDER BY s.t
+$$;
+
+-- ucCharts: "[LoadSummarizedDelinquencies]" @RefID, @RefType, @UserID, @ShowInactiveClients -> the level's open delinquencies,
+-- counted by their stage's name (the chart looks the stage up by it).
+CREATE OR REPLACE FUNCTION LoadSummarizedDelinquencies(p_RefID integer, p_RefType integer, p_UserID integer, p_ShowInactiveClients boolean)
+RETURNS TABLE (StatusText varchar, StatusCount integer, StatusColor integer) LANGUAGE sql STABLE AS $$
+  SELECT s.StageName::varchar, count(*)::integer, NULL::integer
+  FROM Delinquencies d JOIN DelinquencyStages s ON s.StageID = d.StageID
+  WHERE NOT d.IsDeleted AND coalesce(d.Closed, 0) = 0 AND summarized_inscope(d.ClientID, d.GroupID, d.UnitID, $1, $2, $4)
+  GROUP BY s.StageName, s.DisplayOrder ORDER BY s.DisplayOrder, s.StageName
+$$;
+
+-- ucCharts: "[LoadSummarizedInvoices]" @VisibleStatuses (the invoice viewer's statuses to show), @RefID, @RefType, @UserID,
+-- @ShowInactiveClients, @Days -> for each status to show, the level's invoices of the last @Days (by invoice date) in it: the
+-- workflow step an invoice stands at (Created ... Board Approved, Ready to Pay), on hold, rejected, voided, its payment, or the
+-- approval its association's workflow still awaits.
+CREATE OR REPLACE FUNCTION LoadSummarizedInvoices(p_VisibleStatuses integer[], p_RefID integer, p_RefType integer, p_UserID integer,
+  p_ShowInactiveClients boolean, p_Days integer)
+RETURNS TABLE (StatusText varchar, StatusCount integer, StatusColor integer) LANGUAGE sql STABLE AS $$
+  SELECT (ARRAY['Created', 'Received', 'Validated', 'On Hold', 'Posted to GL', 'AP Approved', 'Manager Approved', 'Board Approved', 'Ready to Pay',
+                'Rejected', 'Voided', 'Partially Paid', 'Fully Paid', 'Overpaid', 'Awaiting AP Approval', 'Awaiting Manager Approval',
+                'Awaiting Board Approval'])[st]::varchar, count(*)::integer, NULL::integer
+  FROM unnest($1) st CROSS JOIN Invoices i
+    CROSS JOIN LATERAL (SELECT (SELECT x.PaymentStatus FROM GetInvoicePaymentStatus(i.InvoiceID) x) AS paid,
+      (SELECT w FROM PaymentWorkflowDefinitions w WHERE w.ClientID = i.ClientID ORDER BY w.WorkflowID LIMIT 1) AS w) p
+    CROSS JOIN LATERAL (SELECT i.Voided OR coalesce(i.Rejected, false) OR p.paid >= 2 AS done) d
+  WHERE NOT i.IsDeleted AND i.InvoiceDate >= LOCALTIMESTAMP - make_interval(days => coalesce($6, 90))
+    AND summarized_inscope(i.ClientID, NULL, NULL, $2, $3, $5)
+    AND CASE st WHEN 10 THEN coalesce(i.Rejected, false) WHEN 11 THEN i.Voided WHEN 12 THEN p.paid = 1 AND NOT i.Voided
+      WHEN 13 THEN p.paid = 2 AND NOT i.Voided WHEN 14 THEN p.paid = 3 AND NOT i.Voided
+      ELSE NOT d.done AND CASE st WHEN 1 THEN NOT i.Received WHEN 2 THEN i.Received AND NOT i.Validated WHEN 3 THEN i.Validated AND NOT i.APApproved
+        WHEN 4 THEN i.OnHold WHEN 6 THEN i.APApproved AND NOT i.MgrApproved WHEN 7 THEN i.MgrApproved AND NOT coalesce(i.BoardApproved, false)
+        WHEN 8 THEN coalesce(i.BoardApproved, false) AND NOT i.ReadyToPay WHEN 9 THEN i.ReadyToPay
+        WHEN 15 THEN coalesce((p.w).APApproved, true) AND NOT i.APApproved
+        WHEN 16 THEN coalesce((p.w).MgrApproved, false) AND i.APApproved AND NOT i.MgrApproved
+        WHEN 17 THEN coalesce((p.w).BoardApproved, false) AND i.MgrApproved AND NOT coalesce(i.BoardApproved, false) ELSE false END END
+  GROUP BY st ORDER BY st
+$$;

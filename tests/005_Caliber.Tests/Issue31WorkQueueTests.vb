@@ -84,4 +84,30 @@ Public Class Issue31WorkQueueTests
                     End Using
                 End Sub)
     End Sub
+
+    ' The slices a dashboard chart shows: its series' rows, by status text.
+    Private Shared Function Slices(charts As ucCharts, chart As String) As Dictionary(Of String, Integer)
+        Dim series As Object = CType(Member(charts, chart), DevExpress.XtraCharts.ChartControl).Series(0)
+        Return CType(series.DataSource, DataTable).Rows.Cast(Of DataRow).ToDictionary(Function(r) CStr(r("StatusText")), Function(r) CInt(r("StatusCount")))
+    End Function
+
+    ' Dashboard charts (ucCharts.LoadCharts) on an association's dashboard: each chart counts the
+    ' association's open items of the sample book by the status its viewer filters on.
+    <Fact>
+    Public Sub AssociationDashboardCharts_CountTheOpenItemsByStatus()
+        Caliber.Globals.gUserSettingsPath = SettingsPath()
+        Caliber.Globals.gCore = New DataCore.Core(Caliber.Globals.DT)
+        Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(New Common_Objects.Client(Caliber.Globals.DT.ConnectionString, Caliber.Globals.DT.URL, Caliber.Globals.DT.ConnectionType, 1) With {.ClientID = 1})
+        ChartsSettings.ActiveDashboard = GetType(ucClient).Name
+        Sta.Run(Sub()
+                    Using charts As New ucCharts()
+                        charts.LoadCharts()
+                        Assert.Equal(New Dictionary(Of String, Integer) From {{"Monitored", 1}, {"Past Due", 1}}, Slices(charts, "chartViolations"))
+                        Assert.Equal(New Dictionary(Of String, Integer) From {{"Past Due", 2}}, Slices(charts, "chartMaintenance"))
+                        Assert.Equal(1, Slices(charts, "chartArchitectures")("Approved"))
+                        Assert.Equal(New Dictionary(Of String, Integer) From {{"Reminder letter", 1}, {"Final notice", 1}}, Slices(charts, "chartDelinquencies"))
+                        Assert.Equal(1, Slices(charts, "chartInvoices")("Awaiting AP Approval"))
+                    End Using
+                End Sub)
+    End Sub
 End Class
