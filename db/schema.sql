@@ -498,6 +498,8 @@ CREATE TABLE IF NOT EXISTS Contacts (
   ClientID integer,
   Email varchar(255)
 );
+-- The contact's two photos (Contact.cs UploadObject/DownloadObject "Photo1", "Photo2").
+ALTER TABLE Contacts ADD COLUMN IF NOT EXISTS Photo1 bytea, ADD COLUMN IF NOT EXISTS Photo2 bytea;
 
 CREATE TABLE IF NOT EXISTS LinkContactToUnitAccount (
   ContactID integer NOT NULL REFERENCES Contacts,
@@ -598,6 +600,8 @@ CREATE TABLE IF NOT EXISTS AccountTypes (
   DebitPositive boolean DEFAULT true,
   DisplayOrder integer DEFAULT 0
 );
+-- IsBankLink: an account of the type stands for a bank account (AccountingRequest, the chart of accounts' new account).
+ALTER TABLE AccountTypes ADD COLUMN IF NOT EXISTS IsBankLink boolean NOT NULL DEFAULT false;
 
 CREATE TABLE IF NOT EXISTS Banks (
   BankID serial PRIMARY KEY,
@@ -2633,7 +2637,7 @@ CREATE TABLE IF NOT EXISTS VersionChanges (
 );
 
 CREATE TABLE IF NOT EXISTS ViolationMonitoredReasons (
-  ReasonID serial PRIMARY KEY,
+  ViolationMonitoredReasonID serial PRIMARY KEY,
   Reason varchar,
   IsDeleted boolean NOT NULL DEFAULT false
 );
@@ -4336,6 +4340,7 @@ CREATE TABLE IF NOT EXISTS Documents (
   WebCategoryID integer,
   DocBLOB bytea
 );
+ALTER TABLE Documents ADD COLUMN IF NOT EXISTS CreatedBy integer;
 
 -- The order an association's reports list the account categories in (frmCategoryOrder).
 CREATE TABLE IF NOT EXISTS ClientAccountCategoryReportOrder (

@@ -784,9 +784,14 @@ END $$;
 
 -- frmDXClientContact / frmProblem / frmDelinquency / frmArchitectural: the vendors assigned to
 -- the association (VendorAssignments RefType 1), active or not.
+-- KBItemIDs: the knowledge-base items the vendor serves, as a comma list (frmProblem lists those vendors first); no
+-- table links a vendor to items, so it is empty.
+DROP FUNCTION IF EXISTS LoadVendorsForClient(integer);
+DROP VIEW IF EXISTS ClientVendorRow;
+CREATE VIEW ClientVendorRow AS SELECT v.*, ''::text AS KBItemIDs FROM Vendors v;
 CREATE OR REPLACE FUNCTION LoadVendorsForClient(ClientID integer)
-RETURNS SETOF Vendors LANGUAGE sql STABLE AS $$
-  SELECT v.* FROM Vendors v
+RETURNS SETOF ClientVendorRow LANGUAGE sql STABLE AS $$
+  SELECT v.* FROM ClientVendorRow v
   WHERE NOT v.IsDeleted AND EXISTS (SELECT 1 FROM VendorAssignments a WHERE a.VendorID = v.VendorID AND a.RefType = 1 AND a.RefID = $1 AND NOT COALESCE(a.DoNotAllow, false))
   ORDER BY v.CompanyName
 $$;
@@ -891,10 +896,11 @@ RETURNS void LANGUAGE sql AS $$
   UPDATE Accounts SET AcctCategoryID = 0, LastModified = LOCALTIMESTAMP, ModifiedBy = $2 WHERE AcctCategoryID = $1;
   UPDATE AccountCategories SET IsDeleted = true, LastModified = LOCALTIMESTAMP, ModifiedBy = $2 WHERE AcctCategoryID = $1;
 $$;
--- The kinds of accounts.
+-- The kinds of accounts (IsBankLink: one that stands for a bank account).
+DROP FUNCTION IF EXISTS LoadAccountTypes();
 CREATE OR REPLACE FUNCTION LoadAccountTypes()
-RETURNS TABLE (AccountTypeID integer, AccountType varchar, DebitPositive boolean, DisplayOrder integer)
-LANGUAGE sql STABLE AS $$ SELECT t.AccountTypeID, t.AccountType, t.DebitPositive, t.DisplayOrder FROM AccountTypes t ORDER BY t.DisplayOrder, t.AccountTypeID $$;
+RETURNS TABLE (AccountTypeID integer, AccountType varchar, DebitPositive boolean, DisplayOrder integer, IsBankLink boolean)
+LANGUAGE sql STABLE AS $$ SELECT t.AccountTypeID, t.AccountType, t.DebitPositive, t.DisplayOrder, t.IsBankLink FROM AccountTypes t ORDER BY t.DisplayOrder, t.AccountTypeID $$;
 -- What still uses an account: posting codes, other associations' charts (same number), budget
 -- lines and sub-accounts.
 CREATE OR REPLACE FUNCTION GetUsedAccountValues(ClientID integer, AccountID integer)
@@ -1041,8 +1047,9 @@ LANGUAGE sql STABLE AS $$
   ORDER BY v.ViolationDate, v.ViolationID
 $$;
 
--- The home's maintenance problems (RefType 3 a home) with their item, status and notes; the
--- wizard sends the viewer's filter values, of which the record alone matters here.
+-- frmChangeOwnerWizard: the home's work orders (RefType 3 a home) as the maintenance viewer's load (LoadProblems) selects them
+-- with the filter values the wizard sends (the open, past due, monitored and service request ones), with their item,
+-- status and notes.
 CREATE OR REPLACE FUNCTION LoadProblemsCOW(RefType integer, RefID integer, p3 integer, p4 integer, p5 integer, p6 integer, p7 integer, p8 integer,
   p9 integer, p10 integer, p11 integer, p12 integer, p13 integer, p14 timestamp, p15 timestamp, p16 integer, p17 integer, p18 integer, p19 integer,
   p20 integer, p21 integer, p22 integer, UserID integer)
@@ -1051,11 +1058,13 @@ RETURNS TABLE (ProblemID integer, GroupID integer, ClientID integer, RefType int
                ProblemStatusID integer, Source integer, Print boolean, VendorID integer, WorkOrderNumber varchar, Description text,
                DeadlineDate timestamp, InspectorID integer, PrintTemplateID integer, AllNotes text)
 LANGUAGE sql STABLE AS $$
-  SELECT m.ProblemID, m.GroupID, m.ClientID, m.RefType, m.RefID, 0, 0, 0::numeric, 0::numeric, m.KBCatID, m.KBItemID, i.ItemName::varchar, m.ProblemDate,
-         m.Status, m.Status, m.ProblemStatusID, 0, false, 0, m.WorkOrderNumber, m.Description, NULL::timestamp, 0, 0,
-         (SELECT string_agg(n.Note, E'\n' ORDER BY n.NoteID) FROM Notes n WHERE n.RefType = 6 AND n.RefID = m.ProblemID AND NOT n.IsDeleted)
-  FROM MaintenanceProblems m LEFT JOIN KBItems i ON i.KBItemID = m.KBItemID
-  WHERE m.RefType = $1 AND m.RefID = $2 AND NOT m.IsDeleted ORDER BY m.ProblemDate, m.ProblemID
+  SELECT m.ProblemID, m.GroupID, m.ClientID, m.RefType, m.RefID, m.LocX, m.LocY,
+         CASE WHEN m.Latitude ~ '^-?[0-9]+(\.[0-9]+)?$' THEN m.Latitude::numeric END, CASE WHEN m.Longitude ~ '^-?[0-9]+(\.[0-9]+)?$' THEN m.Longitude::numeric END,
+         m.KBCatID, m.KBItemID, i.ItemName::varchar, m.ProblemDate, m.Status, m.Status, m.ProblemStatusID, m.Source, m.Print, m.VendorID,
+         m.WorkOrderNumber, m.Description, m.DeadlineDate, m.InspectorID, m.PrintTemplateID, r.AllNotes
+  FROM LoadProblems($1, $2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, $14, $15, $16, $17, $18, $19, $20, $21, $22, $23, 1) r
+    JOIN MaintenanceProblems m ON m.ProblemID = r.ProblemID LEFT JOIN KBItems i ON i.KBItemID = m.KBItemID
+  ORDER BY m.ProblemDate, m.ProblemID
 $$;
 
 -- frmProblem / FrmManageMaintStatuses / the wizard: the maintenance statuses.

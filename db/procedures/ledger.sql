@@ -1504,3 +1504,9 @@ RETURNS SETOF ARTransactions LANGUAGE sql STABLE AS $$
                               UNION SELECT x.InvoiceID FROM AppliedPaymentsAP x WHERE x.PaymentID = $1 AND NOT x.IsDeleted)
   ORDER BY a.ARTransactionID
 $$;
+
+-- ucPostingCodes / frmPostingCodes (Up, Down): "ChangePostingCodePrecedence_v2" (@IDValues: each posting code's ID and its
+-- place in the list, as jsonb rows {id, value}) -> each code's precedence is its place.
+CREATE OR REPLACE FUNCTION ChangePostingCodePrecedence_v2(p_IDValues jsonb) RETURNS void LANGUAGE sql AS $$
+  UPDATE PostingCodes pc SET Precedence = x.value FROM jsonb_to_recordset($1) AS x(id integer, value integer) WHERE pc.PostingCodeID = x.id
+$$;

@@ -576,7 +576,7 @@ CREATE OR REPLACE FUNCTION addviolationmonitoredreason(p_reason varchar, p_useri
 LANGUAGE plpgsql AS $$
 BEGIN
   INSERT INTO ViolationMonitoredReasons (Reason)
-  VALUES (p_reason) RETURNING ReasonID INTO NewID;
+  VALUES (p_reason) RETURNING ViolationMonitoredReasonID INTO NewID;
 END $$;
 
 -- ACHDefinition: "saveachdefinition" (@NewID out) adds or changes a row of ACHDefinitions.
@@ -1030,8 +1030,8 @@ BEGIN
     UPDATE Documents SET ItemID = p_itemid, ItemType = p_itemtype, DocTitle = p_doctitle, UniqueName = p_uniquename, DocPath = p_docpath, AddedBy = p_addedby, Extension = p_extension, UploadDate = p_uploaddate, DocType = p_doctype, DisplayOrder = p_displayorder, DisplayOnWeb = p_displayonweb WHERE DocumentID = p_documentid;
     NewID := p_documentid;
   ELSE
-    INSERT INTO Documents (ItemID, ItemType, DocTitle, UniqueName, DocPath, AddedBy, Extension, UploadDate, DocType, DisplayOrder, DisplayOnWeb)
-    VALUES (p_itemid, p_itemtype, p_doctitle, p_uniquename, p_docpath, p_addedby, p_extension, p_uploaddate, p_doctype, p_displayorder, p_displayonweb) RETURNING DocumentID INTO NewID;
+    INSERT INTO Documents (ItemID, ItemType, DocTitle, UniqueName, DocPath, AddedBy, Extension, UploadDate, DocType, DisplayOrder, DisplayOnWeb, CreatedBy)
+    VALUES (p_itemid, p_itemtype, p_doctitle, p_uniquename, p_docpath, p_addedby, p_extension, p_uploaddate, p_doctype, p_displayorder, p_displayonweb, p_userid) RETURNING DocumentID INTO NewID;
   END IF;
 END $$;
 
@@ -1619,14 +1619,13 @@ LANGUAGE sql STABLE AS $$
   SELECT * FROM ArchitecturalTypes t WHERE NOT t.IsDeleted ORDER BY t.ArchitecturalType
 $$;
 
--- Unit.LoadBillingParameters: "EXEC LoadBillingParametersFromUnitID <UnitID>" -> the home's billing
--- values (Parameter, ParameterID, ParameterValue): square footage, billing value, ownership shares.
+-- Unit.LoadBillingParameters: "EXEC LoadBillingParametersFromUnitID <UnitID>" -> the billing parameters (UnitBillingParameters),
+-- each with the home's value of it (UnitBillingParameterDetails, which the unit form saves; 0 where none is saved).
 CREATE OR REPLACE FUNCTION LoadBillingParametersFromUnitID(p_UnitID integer) RETURNS TABLE (ParameterID integer, Parameter text, ParameterValue double precision)
 LANGUAGE sql STABLE AS $$
-  SELECT v.id, v.name, v.val FROM Units u,
-    LATERAL (VALUES (1, 'Billable Square Feet', u.BillableSQFT::float8), (2, 'Billing Value', u.BillingValue::float8),
-                    (3, 'Percent Ownership', u.PercentOwnership::float8), (4, 'Percent Other', u.PercentOther::float8)) AS v(id, name, val)
-  WHERE u.UnitID = $1
+  SELECT p.ParameterID, p.Parameter::text, coalesce((SELECT d.ParameterValue FROM UnitBillingParameterDetails d
+                                                     WHERE d.ParameterID = p.ParameterID AND d.UnitID = $1 ORDER BY d.ID DESC LIMIT 1), 0)::float8
+  FROM UnitBillingParameters p WHERE NOT p.IsDeleted ORDER BY p.Parameter, p.ParameterID
 $$;
 
 -- Client.LoadPaymentWorkflowDefinition, frmInvoiceEntry: "EXEC LoadBoardAdvancedOptions <ClientID>".
@@ -1810,10 +1809,14 @@ LANGUAGE sql STABLE AS $$
   SELECT * FROM DepositItems d WHERE d.DepositID = $1 AND NOT d.IsDeleted ORDER BY d.DepositItemID
 $$;
 
--- ucDXDocuments, LoadFunctionsData: "LoadDocuments" (@ItemType, @ItemID) -> the object's documents.
-CREATE OR REPLACE FUNCTION LoadDocuments(p_ItemType integer, p_ItemID integer) RETURNS SETOF Documents
+-- ucDXDocuments, LoadFunctionsData: "LoadDocuments" (@ItemType, @ItemID) -> the object's documents, each with the size of its
+-- stored file (DocSize) and IsDeletable (nothing here holds a document back: NULL keeps the program's default).
+DROP FUNCTION IF EXISTS LoadDocuments(integer, integer);
+DROP VIEW IF EXISTS DocumentRow;
+CREATE VIEW DocumentRow AS SELECT d.*, pg_size_pretty(octet_length(d.DocBLOB)::bigint) AS DocSize, NULL::boolean AS IsDeletable FROM Documents d;
+CREATE OR REPLACE FUNCTION LoadDocuments(p_ItemType integer, p_ItemID integer) RETURNS SETOF DocumentRow
 LANGUAGE sql STABLE AS $$
-  SELECT * FROM Documents d WHERE d.ItemType = $1 AND d.ItemID = $2 AND NOT d.IsDeleted ORDER BY d.DisplayOrder, d.DocumentID
+  SELECT * FROM DocumentRow d WHERE d.ItemType = $1 AND d.ItemID = $2 AND NOT d.IsDeleted ORDER BY d.DisplayOrder, d.DocumentID
 $$;
 
 -- UnitAccount.LoadEmergencyContacts: "EXEC LoadEmergencyContacts <UnitAccountID>".
@@ -2334,7 +2337,7 @@ $$;
 -- ViolationMonitoredReason.Delete: "DeleteViolationMonitoredReason" (@ViolationMonitoredReasonID, @UserID).
 CREATE OR REPLACE FUNCTION DeleteViolationMonitoredReason(p_ReasonID integer, p_UserID integer) RETURNS void
 LANGUAGE sql AS $$
-  UPDATE ViolationMonitoredReasons SET IsDeleted = true WHERE ReasonID = $1
+  UPDATE ViolationMonitoredReasons SET IsDeleted = true WHERE ViolationMonitoredReasonID = $1
 $$;
 
 -- CFType: "ClearClientCFLink" (@ClientID, @CFTypeID, @UserID) unlinks the custom field type from the client.

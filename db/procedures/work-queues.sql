@@ -420,7 +420,7 @@ $$;
 
 -- frmAltHistory: "EXEC [GetAlertHistory] <UserID>, <filter>" -> two tables, handed over as cursors (the stand-in
 -- reads them as the procedure's result sets): the user's alerts of the period (filter 0-3: the past 3, 6, 9,
--- 12 months; 4: all) and, by AlertID, the user's link to each (shown, handled, reminder).
+-- 12 months; 4: all) and, by AlertID, the user's link to each (its alert's type, shown, handled, reminder).
 CREATE OR REPLACE FUNCTION GetAlertHistory(p_UserID integer, p_Filter integer)
 RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
 DECLARE v_from timestamp := CASE WHEN p_Filter BETWEEN 0 AND 3 THEN now()::timestamp - make_interval(months => 3 * (p_Filter + 1)) ELSE '-infinity'::timestamp END;
@@ -432,7 +432,7 @@ BEGIN
     WHERE a.AlertDate >= $2 AND EXISTS (SELECT 1 FROM AlertLinks l WHERE l.AlertID = a.AlertID AND l.UserID = $1)
     ORDER BY a.AlertDate DESC, a.AlertID DESC' USING p_UserID, v_from;
   EXECUTE 'DECLARE getalerthistory_links CURSOR WITH HOLD FOR
-    SELECT l.AlertID, l.IsDisplayed, l.Handled, l.HandledDate, l.DisplayOn FROM AlertLinks l JOIN Alerts a ON a.AlertID = l.AlertID
+    SELECT l.AlertID, a.AlertType, l.IsDisplayed, l.Handled, l.HandledDate, l.DisplayOn FROM AlertLinks l JOIN Alerts a ON a.AlertID = l.AlertID
     WHERE l.UserID = $1 AND a.AlertDate >= $2 ORDER BY l.AlertID' USING p_UserID, v_from;
   RETURN NEXT 'getalerthistory_alerts';
   RETURN NEXT 'getalerthistory_links';
@@ -1311,9 +1311,9 @@ CREATE OR REPLACE FUNCTION SaveArcStepOverride(p_ID integer, p_StepID integer, p
   p_UserID integer) RETURNS void
 LANGUAGE plpgsql AS $$
 BEGIN
-  UPDATE ArcStepOverrides SET IsDeleted = false, ModifiedBy = p_UserID
+  UPDATE ArcStepOverrides SET IsDeleted = coalesce(p_IsDeleted, false), ModifiedBy = p_UserID
   WHERE StepID = p_StepID AND ClientID = p_ClientID AND ArcItemID = coalesce(p_ArcItemID, 0);
-  IF NOT FOUND THEN
+  IF NOT FOUND AND NOT coalesce(p_IsDeleted, false) THEN
     INSERT INTO ArcStepOverrides (StepID, ClientID, ArcItemID, ModifiedBy) VALUES (p_StepID, p_ClientID, coalesce(p_ArcItemID, 0), p_UserID);
   END IF;
 END $$;
@@ -2004,7 +2004,7 @@ CREATE VIEW ViolationViewerRow AS
       LEFT JOIN Clients c ON c.ClientID = v.ClientID LEFT JOIN Groups g ON g.GroupID = v.GroupID LEFT JOIN Units u ON u.UnitID = v.UnitID
       LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = v.UnitAccountID LEFT JOIN KBCategories k ON k.KBCatID = v.KBCatID
       LEFT JOIN KBItems i ON i.KBItemID = v.KBItemID LEFT JOIN Employees e ON e.EmployeeID = v.InspectorID
-      LEFT JOIN ViolationMonitoredReasons mr ON mr.ReasonID = v.MonitoredReasonID
+      LEFT JOIN ViolationMonitoredReasons mr ON mr.ViolationMonitoredReasonID = v.MonitoredReasonID
       LEFT JOIN LATERAL (SELECT a.* FROM ViolationActions a WHERE a.ViolationID = v.ViolationID AND NOT a.IsDeleted
                          ORDER BY a.ActionDate DESC, a.VActionID DESC LIMIT 1) la ON true
       LEFT JOIN NotificationStages st ON st.StageID = la.StageID
@@ -2014,7 +2014,7 @@ CREATE VIEW ViolationViewerRow AS
 -- <past due>, <monitored>, <closed>, <bypassed> (flags 1/0), <custom dates>, <from>, <to>, <InspectorID>, <KBCatID>, <KBItemID>,
 -- <date from: 0 created, 1 last status, 2 last action>, <UserID>, <show inactive associations>" -> the violations of the scope
 -- (0: any) in the chosen statuses (awaiting printing: a letter waits), dates, category and item; the inspector filters
--- only when it is not the viewing user (the viewer sends the user for "any inspector").
+-- only when it is not the viewing user (the viewer sends the user for "any inspector"); -1 is any inspector, category, item.
 CREATE OR REPLACE FUNCTION LoadViolations(p_UnitID integer, p_GroupID integer, p_ClientID integer, p_DivisionID integer, p_All integer,
   p_AwaitingPrinting integer, p_Open integer, p_PastDue integer, p_Monitored integer, p_Closed integer, p_Bypassed integer, p_CustomDates integer,
   p_DateStart timestamp, p_DateEnd timestamp, p_InspectorID integer, p_KBCatID integer, p_KBItemID integer, p_DateFromOption integer, p_UserID integer,
@@ -2032,8 +2032,8 @@ LANGUAGE sql STABLE AS $$
     AND (coalesce($12, 0) = 0 OR CASE coalesce($18, 0) WHEN 2 THEN coalesce(r.LastVActionDate, r.ViolationDate)
                                                       WHEN 1 THEN coalesce(r.ClosedDate, r.LastVActionDate, r.ViolationDate)
                                                       ELSE r.ViolationDate END BETWEEN coalesce($13, '-infinity') AND coalesce($14, 'infinity'))
-    AND (coalesce($15, 0) = 0 OR $15 = $19 OR r.InspectorID = $15)
-    AND (coalesce($16, 0) = 0 OR r.KBCatID = $16) AND (coalesce($17, 0) = 0 OR r.KBItemID = $17)
+    AND (coalesce($15, 0) <= 0 OR $15 = $19 OR r.InspectorID = $15)
+    AND (coalesce($16, 0) <= 0 OR r.KBCatID = $16) AND (coalesce($17, 0) <= 0 OR r.KBItemID = $17)
   ORDER BY r.ViolationDate DESC
 $$;
 
@@ -2149,7 +2149,8 @@ CREATE VIEW ProblemViewerRow AS
 -- <awaiting printing>, <open>, <past due>, <monitored>, <service requests>, <closed> (1/0), <all dates>, <from>, <to>, <InspectorID>,
 -- <KBCatID>, <KBItemID>, <VendorID>, <invoiced: 0 any, 1 yes, 2 no>, <AssignedTo>, <dates are the closing date>, <UserID>,
 -- <show inactive associations>" -> the work orders of the scope (0: any) in the chosen statuses and dates; the inspector
--- filters only when it is not the viewing user (the viewer sends the user for "any inspector").
+-- filters only when it is not the viewing user (the viewer sends the user for "any inspector"); -1 is any inspector, category,
+-- item, vendor, invoicing or assignee.
 CREATE OR REPLACE FUNCTION LoadProblems(p_Level integer, p_RefID integer, p_GroupID integer, p_ClientID integer, p_DivisionID integer, p_All integer,
   p_AwaitingPrinting integer, p_Open integer, p_PastDue integer, p_Monitored integer, p_ServiceRequests integer, p_Closed integer, p_AllDates integer,
   p_DateStart timestamp, p_DateEnd timestamp, p_InspectorID integer, p_KBCatID integer, p_KBItemID integer, p_VendorID integer, p_Invoiced integer,
@@ -2167,10 +2168,10 @@ LANGUAGE sql STABLE AS $$
          OR (coalesce($10, 0) <> 0 AND r.Status = 2) OR (coalesce($11, 0) <> 0 AND r.Status = 3) OR (coalesce($12, 0) <> 0 AND r.Status = 1))
     AND (coalesce($13, 1) <> 0 OR CASE WHEN coalesce($22, 0) <> 0 THEN r.ClosedDate ELSE r.ProblemDate END
                                   BETWEEN coalesce($14, '-infinity') AND coalesce($15, 'infinity'))
-    AND (coalesce($16, 0) = 0 OR $16 = $23 OR r.InspectorID = $16)
-    AND (coalesce($17, 0) = 0 OR r.KBCatID = $17) AND (coalesce($18, 0) = 0 OR r.KBItemID = $18) AND (coalesce($19, 0) = 0 OR r.VendorID = $19)
-    AND (coalesce($20, 0) = 0 OR ($20 = 1 AND coalesce(r.Invoiced, false)) OR ($20 = 2 AND NOT coalesce(r.Invoiced, false)))
-    AND (coalesce($21, 0) = 0 OR r.AssignedTo = $21)
+    AND (coalesce($16, 0) <= 0 OR $16 = $23 OR r.InspectorID = $16)
+    AND (coalesce($17, 0) <= 0 OR r.KBCatID = $17) AND (coalesce($18, 0) <= 0 OR r.KBItemID = $18) AND (coalesce($19, 0) <= 0 OR r.VendorID = $19)
+    AND (coalesce($20, 0) NOT IN (1, 2) OR ($20 = 1 AND coalesce(r.Invoiced, false)) OR ($20 = 2 AND NOT coalesce(r.Invoiced, false)))
+    AND (coalesce($21, 0) <= 0 OR r.AssignedTo = $21)
   ORDER BY r.ProblemDate DESC
 $$;
 
@@ -2545,4 +2546,31 @@ RETURNS TABLE (StatusText varchar, StatusCount integer, StatusColor integer) LAN
         WHEN 16 THEN coalesce((p.w).MgrApproved, false) AND i.APApproved AND NOT i.MgrApproved
         WHEN 17 THEN coalesce((p.w).BoardApproved, false) AND i.MgrApproved AND NOT coalesce(i.BoardApproved, false) ELSE false END END
   GROUP BY st ORDER BY st
+$$;
+
+-- frmViolation: dbo.GetRequiredAction(<KBItemID>, <ClientID>) -> the action the item requires: the association's override of
+-- the item where it sets one, else the item's own.
+CREATE OR REPLACE FUNCTION GetRequiredAction(p_KBItemID integer, p_ClientID integer) RETURNS text LANGUAGE sql STABLE AS $$
+  SELECT coalesce((SELECT nullif(o.RequiredAction, '') FROM KBItemOverrides o WHERE o.KBItemID = $1 AND o.ClientID = $2 AND NOT o.IsDeleted
+                   ORDER BY o.ID DESC LIMIT 1), (SELECT i.RequiredAction FROM KBItems i WHERE i.KBItemID = $1), '')
+$$;
+
+-- Unit / CommonArea.UpdateColorBitmask: dbo.GetColorBitmask(<RefType 3 a home, 4 a common area>, <its ID>, <0 violations, else
+-- work orders>) -> the bits the unit list and plat map colour by: 1 open, 2 past due, 8 monitored, 16 a service request.
+CREATE OR REPLACE FUNCTION GetColorBitmask(p_RefType integer, p_RefID integer, p_Mode integer) RETURNS integer LANGUAGE sql STABLE AS $$
+  SELECT coalesce(bit_or(CASE WHEN r.StatusText = 'Open' THEN 1 WHEN r.StatusText = 'Past Due' THEN 2 WHEN r.Status = 2 THEN 8
+                              WHEN r.Status = 3 AND $3 <> 0 THEN 16 ELSE 0 END), 0)
+  FROM (SELECT v.Status, v.StatusText FROM ViolationViewerRow v WHERE $3 = 0 AND $1 = 3 AND v.UnitID = $2 AND NOT v.IsDeleted
+        UNION ALL SELECT p.Status, p.StatusText FROM ProblemViewerRow p WHERE $3 <> 0 AND p.RefType = $1 AND p.RefID = $2 AND NOT p.IsDeleted) r
+$$;
+
+-- frmOwnerAccounts / frmRentalOwnerAccounts (Send Letter): dbo.GetMailMatrixSettingsForID(<ID>, <ObjectType: 24 a contact, 25 a
+-- board member, 14 a vendor>) -> "TemplateID,Mail,Email|..." for each letter template in the mailing matrix, with the
+-- recipient's choice for that correspondence (its default where none is set); '' where no template is in the matrix.
+CREATE OR REPLACE FUNCTION GetMailMatrixSettingsForID(p_RefID integer, p_ObjectType integer) RETURNS text LANGUAGE sql STABLE AS $$
+  SELECT coalesce(string_agg(d.TemplateID || ',' || coalesce(m.Mail, (d.DefaultBitMask & 1) <> 0) || ',' || coalesce(m.Email, (d.DefaultBitMask & 2) <> 0), '|'
+                             ORDER BY d.TemplateID), '')
+  FROM MailingMatrixDefaults d
+    LEFT JOIN LoadMailingMatrixItems($1, CASE $2 WHEN 25 THEN 1 WHEN 14 THEN 2 ELSE 0 END) m ON lower(m.Correspondence) = lower(d.Correspondence)
+  WHERE coalesce(d.TemplateID, 0) > 0 AND coalesce(d.UserType, 0) = CASE $2 WHEN 25 THEN 1 WHEN 14 THEN 2 ELSE 0 END
 $$;
