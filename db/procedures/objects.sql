@@ -1027,7 +1027,7 @@ CREATE OR REPLACE FUNCTION savedocument(p_documentid integer, p_itemid integer, 
 LANGUAGE plpgsql AS $$
 BEGIN
   IF coalesce(p_documentid, 0) > 0 THEN
-    UPDATE Documents SET ItemID = p_itemid, ItemType = p_itemtype, DocTitle = p_doctitle, UniqueName = p_uniquename, DocPath = p_docpath, AddedBy = p_addedby, Extension = p_extension, UploadDate = p_uploaddate, DocType = p_doctype, DisplayOrder = p_displayorder, DisplayOnWeb = p_displayonweb WHERE DocumentID = p_documentid;
+    UPDATE Documents SET ItemID = p_itemid, ItemType = p_itemtype, DocTitle = p_doctitle, UniqueName = p_uniquename, DocPath = p_docpath, AddedBy = p_addedby, Extension = p_extension, UploadDate = p_uploaddate, DocType = p_doctype, DisplayOrder = p_displayorder, DisplayOnWeb = p_displayonweb, CreatedBy = coalesce(CreatedBy, p_userid) WHERE DocumentID = p_documentid;
     NewID := p_documentid;
   ELSE
     INSERT INTO Documents (ItemID, ItemType, DocTitle, UniqueName, DocPath, AddedBy, Extension, UploadDate, DocType, DisplayOrder, DisplayOnWeb, CreatedBy)

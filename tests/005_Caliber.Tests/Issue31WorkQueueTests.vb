@@ -110,4 +110,49 @@ Public Class Issue31WorkQueueTests
                     End Using
                 End Sub)
     End Sub
+
+    ' Maintenance viewer (frmDXMaintenanceViewer.LoadData) on the whole company with its default
+    ' filters (any inspector and any vendor, sent as -1): it lists the sample book's work orders.
+    <Fact>
+    Public Sub MaintenanceViewer_ListsTheWorkOrdersOnItsDefaultFilters()
+        Caliber.Globals.gUserSettingsPath = SettingsPath()
+        Caliber.Globals.gCore = New DataCore.Core(Caliber.Globals.DT)
+        Sta.Run(Sub()
+                    Using f As New frmDXMaintenanceViewer()
+                        f.GetType().GetMethod("LoadData", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+                        Dim ds = CType(f.GetType().GetField("dsP", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), DataSet)
+                        Assert.Equal({"WO-1001", "WO-1002"}, ds.Tables("P").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("WorkOrderNumber"))).OrderBy(Function(s) s).ToArray())
+                    End Using
+                End Sub)
+    End Sub
+
+    ' Master Chart of Accounts, new account (frmAccount): the account types are offered, the first
+    ' choice blank, each with whether it links a bank account.
+    <Fact>
+    Public Sub NewAccount_OffersTheAccountTypes()
+        Sta.Run(Sub()
+                    Using f As New frmAccount(False, True)
+                        f.GetType().GetMethod("LoadAccountTypes", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+                        Dim types As Object = Member(f, "cboAccountTypes")
+                        Dim items = CType(types.Items, IEnumerable).Cast(Of Common_Objects.ListItem)().ToList()
+                        Assert.Equal({"", "Asset", "Liability", "Equity", "Income", "Expense"}, items.Select(Function(i) i.Text).ToArray())
+                        Assert.False(CType(items(1).Tag, AccountType).IsBankLink)
+                    End Using
+                End Sub)
+    End Sub
+
+    ' Documents of a home (CommonFunctions.SaveDocument, then GetDocuments as the documents control
+    ' loads them): two documents attached to a home are listed again with their size.
+    <Fact>
+    Public Sub TwoDocumentsAttachedToAHome_AreListedAgain()
+        Const home = 1
+        For Each title In {"Fence plan", "Survey"}
+            Common_Objects.CommonFunctions.SaveDocument(New CommonClasses.Document With {.ItemID = home, .ItemType = AlmeVo.Enums.ObjectTypes.Unit,
+                .DocTitle = title, .Extension = "pdf", .Bin = Text.Encoding.ASCII.GetBytes(title), .CreatedBy = 1}, Caliber.Globals.DT)
+        Next
+        Dim docs = Common_Objects.CommonFunctions.GetDocuments(home, AlmeVo.Enums.ObjectTypes.Unit, Caliber.Globals.DT)
+        Assert.Equal({"Fence plan", "Survey"}, docs.Select(Function(d) d.DocTitle).OrderBy(Function(t) t).ToArray())
+        Assert.Equal({"10 bytes", "6 bytes"}, docs.OrderBy(Function(d) d.DocTitle).Select(Function(d) d.DocSize).ToArray())
+        Assert.All(docs, Sub(d) Assert.Equal(1, d.CreatedBy))
+    End Sub
 End Class
