@@ -155,4 +155,40 @@ Public Class Issue31WorkQueueTests
         Assert.Equal({"10 bytes", "6 bytes"}, docs.OrderBy(Function(d) d.DocTitle).Select(Function(d) d.DocSize).ToArray())
         Assert.All(docs, Sub(d) Assert.Equal(1, d.CreatedBy))
     End Sub
+
+    ' New work order (frmProblem.LoadVendors): the association's vendors are offered, each with the
+    ' knowledge-base items it serves.
+    <Fact>
+    Public Sub NewWorkOrder_OffersTheAssociationsVendors()
+        Dim client As New Common_Objects.Client(Caliber.Globals.DT.ConnectionString, Caliber.Globals.DT.URL, Caliber.Globals.DT.ConnectionType, 1) With {.ClientID = 1}
+        Sta.Run(Sub()
+                    Using f As New frmProblem()
+                        f.GetType().GetField("curClient", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, client)
+                        f.GetType().GetMethod("LoadVendors", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+                        Assert.Equal({"Greenway Landscaping"}, client.Vendors.Cast(Of ClientVendor).Select(Function(v) v.CompanyName).ToArray())
+                        Assert.Equal("", client.Vendors.Cast(Of ClientVendor).Single().KBItemIDs)
+                    End Using
+                End Sub)
+    End Sub
+
+    ' A home's colours on the unit list and plat map (Unit.UpdateColorBitmask, as frmViolation and
+    ' frmProblem call it): the sample book's second home has a monitored violation (8) and a past
+    ' due work order (2).
+    <Fact>
+    Public Sub AHomesColours_ShowItsMonitoredViolationAndPastDueWorkOrder()
+        Dim home As New Common_Objects.Unit(2)
+        home.UpdateColorBitmask(Common_Objects.Unit.eColorBits.Violations)
+        home.UpdateColorBitmask(Common_Objects.Unit.eColorBits.Problems)
+        Assert.Equal({8, 2}, {home.ViolationBitmask, home.MaintenanceBitmask})
+    End Sub
+
+    ' A home's billing values (Unit.LoadBillingParameters, as the unit form shows them): the
+    ' association's billing parameters, each with the value saved for this home.
+    <Fact>
+    Public Sub AHomesBillingValues_AreTheSavedParameterValues()
+        Dim home As New Common_Objects.Unit(2)
+        home.LoadBillingParameters()
+        Assert.Equal({"Ownership", "Square Feet"}, home.BillingParameters.Cast(Of Common_Objects.ListItem).Select(Function(l) l.Text).ToArray())
+        Assert.Equal(2100.0, CDbl(home.BillingParameters.Cast(Of Common_Objects.ListItem).Last().Tag))
+    End Sub
 End Class
