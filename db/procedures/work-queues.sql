@@ -420,7 +420,7 @@ $$;
 
 -- frmAltHistory: "EXEC [GetAlertHistory] <UserID>, <filter>" -> two tables, handed over as cursors (the stand-in
 -- reads them as the procedure's result sets): the user's alerts of the period (filter 0-3: the past 3, 6, 9,
--- 12 months; 4: all) and, by AlertID, the user's link to each (shown, handled, reminder).
+-- 12 months; 4: all) and, by AlertID, the user's link to each (its alert's type, shown, handled, reminder).
 CREATE OR REPLACE FUNCTION GetAlertHistory(p_UserID integer, p_Filter integer)
 RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
 DECLARE v_from timestamp := CASE WHEN p_Filter BETWEEN 0 AND 3 THEN now()::timestamp - make_interval(months => 3 * (p_Filter + 1)) ELSE '-infinity'::timestamp END;
@@ -432,7 +432,7 @@ BEGIN
     WHERE a.AlertDate >= $2 AND EXISTS (SELECT 1 FROM AlertLinks l WHERE l.AlertID = a.AlertID AND l.UserID = $1)
     ORDER BY a.AlertDate DESC, a.AlertID DESC' USING p_UserID, v_from;
   EXECUTE 'DECLARE getalerthistory_links CURSOR WITH HOLD FOR
-    SELECT l.AlertID, l.IsDisplayed, l.Handled, l.HandledDate, l.DisplayOn FROM AlertLinks l JOIN Alerts a ON a.AlertID = l.AlertID
+    SELECT l.AlertID, a.AlertType, l.IsDisplayed, l.Handled, l.HandledDate, l.DisplayOn FROM AlertLinks l JOIN Alerts a ON a.AlertID = l.AlertID
     WHERE l.UserID = $1 AND a.AlertDate >= $2 ORDER BY l.AlertID' USING p_UserID, v_from;
   RETURN NEXT 'getalerthistory_alerts';
   RETURN NEXT 'getalerthistory_links';
@@ -1311,9 +1311,9 @@ CREATE OR REPLACE FUNCTION SaveArcStepOverride(p_ID integer, p_StepID integer, p
   p_UserID integer) RETURNS void
 LANGUAGE plpgsql AS $$
 BEGIN
-  UPDATE ArcStepOverrides SET IsDeleted = false, ModifiedBy = p_UserID
+  UPDATE ArcStepOverrides SET IsDeleted = coalesce(p_IsDeleted, false), ModifiedBy = p_UserID
   WHERE StepID = p_StepID AND ClientID = p_ClientID AND ArcItemID = coalesce(p_ArcItemID, 0);
-  IF NOT FOUND THEN
+  IF NOT FOUND AND NOT coalesce(p_IsDeleted, false) THEN
     INSERT INTO ArcStepOverrides (StepID, ClientID, ArcItemID, ModifiedBy) VALUES (p_StepID, p_ClientID, coalesce(p_ArcItemID, 0), p_UserID);
   END IF;
 END $$;
@@ -2004,7 +2004,7 @@ CREATE VIEW ViolationViewerRow AS
       LEFT JOIN Clients c ON c.ClientID = v.ClientID LEFT JOIN Groups g ON g.GroupID = v.GroupID LEFT JOIN Units u ON u.UnitID = v.UnitID
       LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = v.UnitAccountID LEFT JOIN KBCategories k ON k.KBCatID = v.KBCatID
       LEFT JOIN KBItems i ON i.KBItemID = v.KBItemID LEFT JOIN Employees e ON e.EmployeeID = v.InspectorID
-      LEFT JOIN ViolationMonitoredReasons mr ON mr.ReasonID = v.MonitoredReasonID
+      LEFT JOIN ViolationMonitoredReasons mr ON mr.ViolationMonitoredReasonID = v.MonitoredReasonID
       LEFT JOIN LATERAL (SELECT a.* FROM ViolationActions a WHERE a.ViolationID = v.ViolationID AND NOT a.IsDeleted
                          ORDER BY a.ActionDate DESC, a.VActionID DESC LIMIT 1) la ON true
       LEFT JOIN NotificationStages st ON st.StageID = la.StageID
@@ -2014,7 +2014,7 @@ CREATE VIEW ViolationViewerRow AS
 -- <past due>, <monitored>, <closed>, <bypassed> (flags 1/0), <custom dates>, <from>, <to>, <InspectorID>, <KBCatID>, <KBItemID>,
 -- <date from: 0 created, 1 last status, 2 last action>, <UserID>, <show inactive associations>" -> the violations of the scope
 -- (0: any) in the chosen statuses (awaiting printing: a letter waits), dates, category and item; the inspector filters
--- only when it is not the viewing user (the viewer sends the user, or -1, for "any inspector").
+-- only when it is not the viewing user (the viewer sends the user, or -1, for "any inspector"); -1 is any inspector, category, item.
 CREATE OR REPLACE FUNCTION LoadViolations(p_UnitID integer, p_GroupID integer, p_ClientID integer, p_DivisionID integer, p_All integer,
   p_AwaitingPrinting integer, p_Open integer, p_PastDue integer, p_Monitored integer, p_Closed integer, p_Bypassed integer, p_CustomDates integer,
   p_DateStart timestamp, p_DateEnd timestamp, p_InspectorID integer, p_KBCatID integer, p_KBItemID integer, p_DateFromOption integer, p_UserID integer,
@@ -2033,7 +2033,7 @@ LANGUAGE sql STABLE AS $$
                                                       WHEN 1 THEN coalesce(r.ClosedDate, r.LastVActionDate, r.ViolationDate)
                                                       ELSE r.ViolationDate END BETWEEN coalesce($13, '-infinity') AND coalesce($14, 'infinity'))
     AND (coalesce($15, 0) <= 0 OR $15 = $19 OR r.InspectorID = $15)
-    AND (coalesce($16, 0) = 0 OR r.KBCatID = $16) AND (coalesce($17, 0) = 0 OR r.KBItemID = $17)
+    AND (coalesce($16, 0) <= 0 OR r.KBCatID = $16) AND (coalesce($17, 0) <= 0 OR r.KBItemID = $17)
   ORDER BY r.ViolationDate DESC
 $$;
 
@@ -2149,7 +2149,8 @@ CREATE VIEW ProblemViewerRow AS
 -- <awaiting printing>, <open>, <past due>, <monitored>, <service requests>, <closed> (1/0), <all dates>, <from>, <to>, <InspectorID>,
 -- <KBCatID>, <KBItemID>, <VendorID>, <invoiced: 0 any, 1 yes, 2 no>, <AssignedTo>, <dates are the closing date>, <UserID>,
 -- <show inactive associations>" -> the work orders of the scope (0: any) in the chosen statuses and dates; the inspector
--- filters only when it is not the viewing user (the viewer sends the user, or -1, for "any inspector"; a VendorID of -1 is any vendor).
+-- filters only when it is not the viewing user (the viewer sends the user, or -1, for "any inspector"); -1 is any inspector, category,
+-- item, vendor, invoicing or assignee.
 CREATE OR REPLACE FUNCTION LoadProblems(p_Level integer, p_RefID integer, p_GroupID integer, p_ClientID integer, p_DivisionID integer, p_All integer,
   p_AwaitingPrinting integer, p_Open integer, p_PastDue integer, p_Monitored integer, p_ServiceRequests integer, p_Closed integer, p_AllDates integer,
   p_DateStart timestamp, p_DateEnd timestamp, p_InspectorID integer, p_KBCatID integer, p_KBItemID integer, p_VendorID integer, p_Invoiced integer,
@@ -2168,9 +2169,9 @@ LANGUAGE sql STABLE AS $$
     AND (coalesce($13, 1) <> 0 OR CASE WHEN coalesce($22, 0) <> 0 THEN r.ClosedDate ELSE r.ProblemDate END
                                   BETWEEN coalesce($14, '-infinity') AND coalesce($15, 'infinity'))
     AND (coalesce($16, 0) <= 0 OR $16 = $23 OR r.InspectorID = $16)
-    AND (coalesce($17, 0) = 0 OR r.KBCatID = $17) AND (coalesce($18, 0) = 0 OR r.KBItemID = $18) AND (coalesce($19, 0) <= 0 OR r.VendorID = $19)
-    AND (coalesce($20, 0) = 0 OR ($20 = 1 AND coalesce(r.Invoiced, false)) OR ($20 = 2 AND NOT coalesce(r.Invoiced, false)))
-    AND (coalesce($21, 0) = 0 OR r.AssignedTo = $21)
+    AND (coalesce($17, 0) <= 0 OR r.KBCatID = $17) AND (coalesce($18, 0) <= 0 OR r.KBItemID = $18) AND (coalesce($19, 0) <= 0 OR r.VendorID = $19)
+    AND (coalesce($20, 0) NOT IN (1, 2) OR ($20 = 1 AND coalesce(r.Invoiced, false)) OR ($20 = 2 AND NOT coalesce(r.Invoiced, false)))
+    AND (coalesce($21, 0) <= 0 OR r.AssignedTo = $21)
   ORDER BY r.ProblemDate DESC
 $$;
 
@@ -2467,4 +2468,109 @@ END $$;
 CREATE OR REPLACE FUNCTION GetProblemNotes(p_ProblemID integer) RETURNS text LANGUAGE sql STABLE AS $$
   SELECT string_agg(to_char(n.NoteDate, 'MM/DD/YYYY') || ': ' || n.Note, E'\n' ORDER BY n.NoteDate, n.NoteID)
   FROM Notes n WHERE n.RefType = 6 AND n.RefID = $1 AND NOT n.IsDeleted
+$$;
+
+-- Dashboard charts (ucCharts): whether an item of an association (and group, home) lies in the dashboard's level (@RefType 3 a
+-- home, 2 a group, 1 an association, 0 a division, -1 the whole company) and its association is shown (active, or inactive
+-- ones shown).
+CREATE OR REPLACE FUNCTION summarized_inscope(p_ClientID integer, p_GroupID integer, p_UnitID integer, p_RefID integer, p_RefType integer,
+  p_ShowInactiveClients boolean) RETURNS boolean LANGUAGE sql STABLE AS $$
+  SELECT EXISTS (SELECT 1 FROM Clients c WHERE c.ClientID = $1 AND NOT c.IsDeleted AND (coalesce($6, false) OR NOT c.InActive)
+    AND CASE $5 WHEN 3 THEN $3 = $4 WHEN 2 THEN $2 = $4 WHEN 1 THEN $1 = $4 WHEN 0 THEN c.DivisionID = $4 ELSE true END)
+$$;
+
+-- ucCharts: "[LoadSummarizedViolations]" @RefID, @RefType, @UserID, @ShowInactiveClients -> the level's violations that are not
+-- closed, counted by the viewer's status (StatusText: Open, Past Due, Monitored, Request), with the slice's colour (ARGB).
+CREATE OR REPLACE FUNCTION LoadSummarizedViolations(p_RefID integer, p_RefType integer, p_UserID integer, p_ShowInactiveClients boolean)
+RETURNS TABLE (StatusText varchar, StatusCount integer, StatusColor integer) LANGUAGE sql STABLE AS $$
+  SELECT s.t, count(*)::integer, CASE s.t WHEN 'Open' THEN -16744448 WHEN 'Past Due' THEN -65536 WHEN 'Monitored' THEN -23296 ELSE -16776961 END
+  FROM ViolationViewerRow r CROSS JOIN LATERAL (SELECT CASE WHEN r.Status = 3 THEN 'Request' ELSE r.StatusText END::varchar AS t) s
+  WHERE NOT coalesce(r.IsDeleted, false) AND r.Status <> 1 AND summarized_inscope(r.ClientID, r.GroupID, r.UnitID, $1, $2, $4)
+  GROUP BY s.t ORDER BY s.t
+$$;
+
+-- ucCharts: "[LoadSummarizedProblems]" @RefID, @RefType, @UserID, @ShowInactiveClients -> the level's work orders that are not
+-- closed, counted by the maintenance viewer's status (Open, Past Due, Monitored, Service Request), with the slice's colour.
+CREATE OR REPLACE FUNCTION LoadSummarizedProblems(p_RefID integer, p_RefType integer, p_UserID integer, p_ShowInactiveClients boolean)
+RETURNS TABLE (StatusText varchar, StatusCount integer, StatusColor integer) LANGUAGE sql STABLE AS $$
+  SELECT r.StatusText, count(*)::integer, CASE r.StatusText WHEN 'Open' THEN -16744448 WHEN 'Past Due' THEN -65536 WHEN 'Monitored' THEN -23296 ELSE -16776961 END
+  FROM ProblemViewerRow r
+  WHERE NOT r.IsDeleted AND r.Status IN (0, 2, 3) AND summarized_inscope(r.ClientID, r.GroupID, r.UnitID, $1, $2, $4)
+  GROUP BY r.StatusText ORDER BY r.StatusText
+$$;
+
+-- ucCharts: "[LoadSummarizedArchitecturalItems]" @RefID, @RefType, @UserID, @Days, @ShowInactiveClients -> the level's requests
+-- started in the last @Days, counted as In Process, Approved or Rejected (PrimaryStatus -1, -2, -3), with the slice's colour.
+CREATE OR REPLACE FUNCTION LoadSummarizedArchitecturalItems(p_RefID integer, p_RefType integer, p_UserID integer, p_Days integer,
+  p_ShowInactiveClients boolean)
+RETURNS TABLE (StatusText varchar, StatusCount integer, StatusColor integer) LANGUAGE sql STABLE AS $$
+  SELECT s.t, count(*)::integer, CASE s.t WHEN 'Approved' THEN -16744448 WHEN 'Rejected' THEN -65536 ELSE -16776961 END
+  FROM ArchitecturalItems a CROSS JOIN LATERAL (SELECT CASE a.PrimaryStatus WHEN -2 THEN 'Approved' WHEN -3 THEN 'Rejected' ELSE 'In Process' END::varchar AS t) s
+  WHERE NOT a.IsDeleted AND a.ProcessStartDate >= LOCALTIMESTAMP - make_interval(days => coalesce($4, 180))
+    AND summarized_inscope(a.ClientID, a.GroupID, a.UnitID, $1, $2, $5)
+  GROUP BY s.t ORDER BY s.t
+$$;
+
+-- ucCharts: "[LoadSummarizedDelinquencies]" @RefID, @RefType, @UserID, @ShowInactiveClients -> the level's open delinquencies,
+-- counted by their stage's name (the chart looks the stage up by it).
+CREATE OR REPLACE FUNCTION LoadSummarizedDelinquencies(p_RefID integer, p_RefType integer, p_UserID integer, p_ShowInactiveClients boolean)
+RETURNS TABLE (StatusText varchar, StatusCount integer, StatusColor integer) LANGUAGE sql STABLE AS $$
+  SELECT s.StageName::varchar, count(*)::integer, NULL::integer
+  FROM Delinquencies d JOIN DelinquencyStages s ON s.StageID = d.StageID
+  WHERE NOT d.IsDeleted AND coalesce(d.Closed, 0) = 0 AND summarized_inscope(d.ClientID, d.GroupID, d.UnitID, $1, $2, $4)
+  GROUP BY s.StageName, s.DisplayOrder ORDER BY s.DisplayOrder, s.StageName
+$$;
+
+-- ucCharts: "[LoadSummarizedInvoices]" @VisibleStatuses (the invoice viewer's statuses to show), @RefID, @RefType, @UserID,
+-- @ShowInactiveClients, @Days -> for each status to show, the level's invoices of the last @Days (by invoice date) in it: the
+-- workflow step an invoice stands at (Created ... Board Approved, Ready to Pay), on hold, rejected, voided, its payment, or the
+-- approval its association's workflow still awaits.
+CREATE OR REPLACE FUNCTION LoadSummarizedInvoices(p_VisibleStatuses integer[], p_RefID integer, p_RefType integer, p_UserID integer,
+  p_ShowInactiveClients boolean, p_Days integer)
+RETURNS TABLE (StatusText varchar, StatusCount integer, StatusColor integer) LANGUAGE sql STABLE AS $$
+  SELECT (ARRAY['Created', 'Received', 'Validated', 'On Hold', 'Posted to GL', 'AP Approved', 'Manager Approved', 'Board Approved', 'Ready to Pay',
+                'Rejected', 'Voided', 'Partially Paid', 'Fully Paid', 'Overpaid', 'Awaiting AP Approval', 'Awaiting Manager Approval',
+                'Awaiting Board Approval'])[st]::varchar, count(*)::integer, NULL::integer
+  FROM unnest($1) st CROSS JOIN Invoices i
+    CROSS JOIN LATERAL (SELECT (SELECT x.PaymentStatus FROM GetInvoicePaymentStatus(i.InvoiceID) x) AS paid,
+      (SELECT w FROM PaymentWorkflowDefinitions w WHERE w.ClientID = i.ClientID ORDER BY w.WorkflowID LIMIT 1) AS w) p
+    CROSS JOIN LATERAL (SELECT i.Voided OR coalesce(i.Rejected, false) OR p.paid >= 2 AS done) d
+  WHERE NOT i.IsDeleted AND i.InvoiceDate >= LOCALTIMESTAMP - make_interval(days => coalesce($6, 90))
+    AND summarized_inscope(i.ClientID, NULL, NULL, $2, $3, $5)
+    AND CASE st WHEN 10 THEN coalesce(i.Rejected, false) WHEN 11 THEN i.Voided WHEN 12 THEN p.paid = 1 AND NOT i.Voided
+      WHEN 13 THEN p.paid = 2 AND NOT i.Voided WHEN 14 THEN p.paid = 3 AND NOT i.Voided
+      ELSE NOT d.done AND CASE st WHEN 1 THEN NOT i.Received WHEN 2 THEN i.Received AND NOT i.Validated WHEN 3 THEN i.Validated AND NOT i.APApproved
+        WHEN 4 THEN i.OnHold WHEN 6 THEN i.APApproved AND NOT i.MgrApproved WHEN 7 THEN i.MgrApproved AND NOT coalesce(i.BoardApproved, false)
+        WHEN 8 THEN coalesce(i.BoardApproved, false) AND NOT i.ReadyToPay WHEN 9 THEN i.ReadyToPay
+        WHEN 15 THEN coalesce((p.w).APApproved, true) AND NOT i.APApproved
+        WHEN 16 THEN coalesce((p.w).MgrApproved, false) AND i.APApproved AND NOT i.MgrApproved
+        WHEN 17 THEN coalesce((p.w).BoardApproved, false) AND i.MgrApproved AND NOT coalesce(i.BoardApproved, false) ELSE false END END
+  GROUP BY st ORDER BY st
+$$;
+
+-- frmViolation: dbo.GetRequiredAction(<KBItemID>, <ClientID>) -> the action the item requires: the association's override of
+-- the item where it sets one, else the item's own.
+CREATE OR REPLACE FUNCTION GetRequiredAction(p_KBItemID integer, p_ClientID integer) RETURNS text LANGUAGE sql STABLE AS $$
+  SELECT coalesce((SELECT nullif(o.RequiredAction, '') FROM KBItemOverrides o WHERE o.KBItemID = $1 AND o.ClientID = $2 AND NOT o.IsDeleted
+                   ORDER BY o.ID DESC LIMIT 1), (SELECT i.RequiredAction FROM KBItems i WHERE i.KBItemID = $1), '')
+$$;
+
+-- Unit / CommonArea.UpdateColorBitmask: dbo.GetColorBitmask(<RefType 3 a home, 4 a common area>, <its ID>, <0 violations, else
+-- work orders>) -> the bits the unit list and plat map colour by: 1 open, 2 past due, 8 monitored, 16 a service request.
+CREATE OR REPLACE FUNCTION GetColorBitmask(p_RefType integer, p_RefID integer, p_Mode integer) RETURNS integer LANGUAGE sql STABLE AS $$
+  SELECT coalesce(bit_or(CASE WHEN r.StatusText = 'Open' THEN 1 WHEN r.StatusText = 'Past Due' THEN 2 WHEN r.Status = 2 THEN 8
+                              WHEN r.Status = 3 AND $3 <> 0 THEN 16 ELSE 0 END), 0)
+  FROM (SELECT v.Status, v.StatusText FROM ViolationViewerRow v WHERE $3 = 0 AND $1 = 3 AND v.UnitID = $2 AND NOT v.IsDeleted
+        UNION ALL SELECT p.Status, p.StatusText FROM ProblemViewerRow p WHERE $3 <> 0 AND p.RefType = $1 AND p.RefID = $2 AND NOT p.IsDeleted) r
+$$;
+
+-- frmOwnerAccounts / frmRentalOwnerAccounts (Send Letter): dbo.GetMailMatrixSettingsForID(<ID>, <ObjectType: 24 a contact, 25 a
+-- board member, 14 a vendor>) -> "TemplateID,Mail,Email|..." for each letter template in the mailing matrix, with the
+-- recipient's choice for that correspondence (its default where none is set); '' where no template is in the matrix.
+CREATE OR REPLACE FUNCTION GetMailMatrixSettingsForID(p_RefID integer, p_ObjectType integer) RETURNS text LANGUAGE sql STABLE AS $$
+  SELECT coalesce(string_agg(d.TemplateID || ',' || coalesce(m.Mail, (d.DefaultBitMask & 1) <> 0) || ',' || coalesce(m.Email, (d.DefaultBitMask & 2) <> 0), '|'
+                             ORDER BY d.TemplateID), '')
+  FROM MailingMatrixDefaults d
+    LEFT JOIN LoadMailingMatrixItems($1, CASE $2 WHEN 25 THEN 1 WHEN 14 THEN 2 ELSE 0 END) m ON lower(m.Correspondence) = lower(d.Correspondence)
+  WHERE coalesce(d.TemplateID, 0) > 0 AND coalesce(d.UserType, 0) = CASE $2 WHEN 25 THEN 1 WHEN 14 THEN 2 ELSE 0 END
 $$;
