@@ -401,6 +401,7 @@ namespace DevExpress.XtraBars
             ToolItem?.Owner?.Focus();
             ToolItem?.Select();
         }
+        public Rectangle ScreenBounds => ToolItem?.Owner == null ? Rectangle.Empty : ToolItem.Owner.RectangleToScreen(ToolItem.Bounds);
     }
 
     public class BarButtonItemLink : BarItemLink { internal BarButtonItemLink(BarItem item, Bar bar) : base(item, bar) { } }
