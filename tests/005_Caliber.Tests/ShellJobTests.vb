@@ -73,7 +73,7 @@ Public Class ShellJobTests
                         Dim tree = Field(Of DevExpress.XtraTreeList.TreeList)(tv, "tvMain")
                         Dim toggle = Field(Of DevExpress.XtraBars.BarButtonItem)(tv, "tsbShowHideInactiveClients")
                         If toggle.Caption = "Show Inactive Clients" Then Invoke(tv, "tsbShowHideInactiveClients_ItemClick", Nothing, Nothing)
-                        Assert.Equal({"0:Home", "1:Springfield Office", "2:Willow Creek HOA", "3:Willow Creek Homes", "1:Harbor View Rentals", "2:Harbor View Units"}, Captions(tree.Nodes))
+                        Assert.Equal({"0:Home", "1:Springfield Office", "2:Willow Creek HOA", "3:Willow Creek Homes", "1:Harbor View Rentals", "2:Harbor View Units", "1:Lakeside Corporate"}, Captions(tree.Nodes))
                         Invoke(tv, "tsbShowHideInactiveClients_ItemClick", Nothing, Nothing)
                         Assert.Equal({"0:Home", "1:Springfield Office"}, Captions(tree.Nodes))
                         Invoke(tv, "tsbShowHideInactiveClients_ItemClick", Nothing, Nothing)
