@@ -649,8 +649,7 @@ INSERT INTO ClientDetails (ClientID) SELECT c.ClientID FROM Clients c WHERE NOT 
 -- Receivables and billing (issue 32): coupon settings of both associations (frmRunCoupons, statements); the operating cash
 -- accounts draft homeowner ACH and Tom Baker (WCH-0003) and Priya Shah (HVR-0101) draft by ACH as Ana Silva does; the
 -- lockbox import type's destination columns and a lockbox import definition of First Community Bank (a text file of
--- comma-separated lines: account number, amount, check number, date); the January payments of Willow Creek applied to its January
--- assessments; a delinquency process with two stages and their late fees, and an interest process, for Willow Creek HOA.
+-- comma-separated lines: account number, amount, check number, date); a delinquency process with two stages and their late fees, and an interest process, for Willow Creek HOA.
 INSERT INTO ClientCouponSettings (ClientID, ClientCouponTypeID, ClientCouponCode, ClientVendorCode, ClientCouponMailCode, BACClientCode, BACClientSuffix,
                                   Message1, Message2, ModifiedBy, LastModified) VALUES
   (1, 1, 'WCH', 'V01', 1, 'WCH', '01', 'Thank you for your payment', 'Dues are due on the 1st', 1, '2026-01-02'),
@@ -699,10 +698,6 @@ SELECT 'First Community Bank Lockbox', 1, 1, 3, 1, convert_to(
 FROM ImportTypes t WHERE t.ImportTypeEnum = 1;
 INSERT INTO ImportLinkToBank (ImportDefID, BankID) SELECT d.ImportDefinitionID, 1 FROM ImportDefinitions d WHERE d.DefinitionName = 'First Community Bank Lockbox';
 
-INSERT INTO AppliedPayments (ARTransChargeID, ARTransPaymentID, Amount, PostingDate, ApplicationType)
-SELECT c.ARTransactionID, p.ARTransactionID, -p.Amount, p.PostingDate, 0 FROM ARTransactions p
-JOIN ARTransactions c ON c.UnitAccountID = p.UnitAccountID AND c.PostingCodeID = 1 AND c.PostingDate = '2026-01-01'
-WHERE p.ClientID = 1 AND p.PostingCodeID = 3 AND p.PostingDate < '2026-02-01';
 INSERT INTO DelinquencyFeeTypes (FeeTypeName) VALUES ('Late Fee'), ('Collection Fee');
 INSERT INTO NotificationProcesses (ProcessName, ProcessType, IsDefaultProcess, TAcctID, ClientID) VALUES ('Standard Collections', 1, true, 1, 0);
 INSERT INTO DelinquencyProcesses (ProcessID, ProcessName, ProcessType, DaysToStartProcess, MinimumBalance, MaximumBalance, GroupTransactions,

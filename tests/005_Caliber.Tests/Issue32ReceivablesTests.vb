@@ -142,11 +142,14 @@ Public Class Issue32ReceivablesTests
         Assert.All(coupons.Cast(Of BelteLin.CouponObject)(), Sub(c) Assert.Equal(153D, c.Amount))
     End Sub
 
-    ' Interest (frmMain, Run Interest Process): the sample process of Willow Creek charges interest
-    ' on the two homes whose January assessment is not paid in full (WCH-0002, WCH-0003).
+    ' Interest (frmMain, Run Interest Process): once the payments are applied (the payment
+    ' application run), the sample process of Willow Creek charges interest on the two homes whose
+    ' January assessment is not paid in full (WCH-0002, WCH-0003).
     <Fact>
     Public Sub InterestRun_ChargesTheTwoHomesThatOwe()
-        Dim ds As New DataSet, er As String = ""
+        Dim ds As New DataSet, er As String = "", applied As Integer
+        Assert.True(New BelteLin.ARAutomation(SharedObjects.Globals.gUsr).RunAutoApplicationOfPaymentsBatched(1, New Date(2000, 1, 1), applied, 0, False, mDB.Data.ConnectionString,
+                                                                                                           mDB.Data.URL, mDB.Data.ConnectionType, True, er), er)
         Dim processes As New ArrayList From {New Delinquency.InterestProcess(CInt(Scalar("SELECT ProcessID FROM InterestProcesses WHERE ClientID = 1")))}
         Assert.True(New Caliber.DelinquencyProcessing(SharedObjects.Globals.gUsr).RunInterestProcess(processes, ds, New Date(2026, 3, 2), True, New Date(2000, 1, 1),
                                                                                                     True, False, Nothing, New List(Of Integer) From {1}, er), er)
