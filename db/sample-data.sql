@@ -664,8 +664,9 @@ INSERT INTO Insurance (Name, RefType, RefID, InsuranceCompany, PolicyNumber, Beg
 VALUES ('General liability', 14, 1, 'Cascade Mutual', 'GL-55012', '2025-07-01', '2027-06-30', 1000000, 1000, 1),
        ('Master policy', 1, 1, 'Northwest Casualty', 'MP-2210', '2025-03-01', '2026-02-28', 5000000, 5000, 1);
 -- The dashboard charts (LoadSummarized*): a violation letter process with its stages, three violations of Willow Creek HOA
--- (open, monitored, closed), a delinquency process with two stages and two open delinquencies, an architectural request
--- approved this month and an invoice received this week.
+-- (open, monitored, closed), a delinquency process with two stages and two open delinquencies, an architectural process with
+-- its stages and a request of it approved this month, an invoice received this week; task statuses (one completes a task)
+-- and an open deposit register of Willow Creek HOA's operating cash with two deposits.
 INSERT INTO NotificationProcesses (ProcessName, ProcessType, IsDefaultProcess) VALUES ('Courtesy letters', 0, true);
 INSERT INTO NotificationStages (ProcessID, SendLetter, FollowUpDays, DisplayOrder)
 SELECT p.ProcessID, true, d, o FROM NotificationProcesses p, (VALUES (14, 1), (30, 2)) s(d, o) WHERE p.ProcessName = 'Courtesy letters';
@@ -680,7 +681,20 @@ WHERE p.ProcessName = 'Standard collections';
 INSERT INTO Delinquencies (ProcessID, StageID, ClientID, GroupID, UnitID, UnitAccountID, DelinquencyDate, Closed)
 SELECT s.ProcessID, s.StageID, 1, 1, u, u, LOCALTIMESTAMP::date - 15, 0 FROM DelinquencyStages s, (VALUES (2, 'REM'), (3, 'FIN')) x(u, c)
 WHERE s.StageCode = x.c;
-INSERT INTO ArchitecturalItems (ClientID, GroupID, UnitID, TAcctID, ProcessStartDate, Status, RequestTypeID, PrimaryStatus, CreatedByType, CreatedBy, ModifiedBy)
-SELECT 1, 1, 2, 0, LOCALTIMESTAMP::date - 5, 0, t.ID, -2, 1, 1, 1 FROM ArchitecturalTypes t WHERE t.ArchitecturalType = 'Fence';
+INSERT INTO NotificationProcesses (ProcessName, ProcessType, IsDefaultProcess) VALUES ('Architectural review', 2, true);
+INSERT INTO ArcStatusTypes (StatusType, StatusText, ModifiedBy) VALUES (0, 'Under review', 1), (1, 'Approved', 1);
+INSERT INTO ArchitecturalStages (ProcessID, StageName, StageCode, Duration, ApprovalStage, StatusID, DisplayOrder)
+SELECT p.ProcessID, n, c, d, c = 'APR', (SELECT s.StatusID FROM ArcStatusTypes s WHERE s.StatusText = st), o
+FROM NotificationProcesses p, (VALUES ('Committee review', 'REV', 14, 'Under review', 1), ('Approved', 'APR', 0, 'Approved', 2)) x(n, c, d, st, o)
+WHERE p.ProcessName = 'Architectural review';
+INSERT INTO ArchitecturalItems (ProcessID, ClientID, GroupID, UnitID, TAcctID, ProcessStartDate, Status, RequestTypeID, PrimaryStatus, CreatedByType, CreatedBy, ModifiedBy)
+SELECT p.ProcessID, 1, 1, 2, 0, LOCALTIMESTAMP::date - 5, 0, t.ID, -2, 1, 1, 1 FROM ArchitecturalTypes t, NotificationProcesses p
+WHERE t.ArchitecturalType = 'Fence' AND p.ProcessName = 'Architectural review';
 INSERT INTO Invoices (ClientID, PayeeType, PayeeID, InvoiceNumber, InvoiceDate, DueDate, PostingDate, Amount, APGLAccountID, PaymentTypeID, Received, ReceivedDate, CreatedBy)
 VALUES (1, 14, 2, 'BS-3001', LOCALTIMESTAMP::date - 2, LOCALTIMESTAMP::date + 28, LOCALTIMESTAMP::date - 2, 180, 4, 1, true, LOCALTIMESTAMP::date - 1, 1);
+INSERT INTO TaskStatuses (StatusName, StatusDesc, IsCompleting, CreatedBy) VALUES ('Not Started', 'Not started yet', false, 1),
+  ('In Progress', 'Being worked on', false, 1), ('Completed', 'Done', true, 1);
+INSERT INTO Deposits (ClientID, BankAccountID, AccountID, UserID, IsOpen, OpenDate, CreatedBy) VALUES (1, 1, 1, 1, true, LOCALTIMESTAMP::date - 1, 1);
+INSERT INTO DepositItems (DepositID, Amount, Payer, CheckNumber, CreatedBy)
+SELECT d.DepositID, a, n, c, 1 FROM Deposits d, (VALUES (250, 'Ana Silva', '1041'), (180, 'Tom Reed', '2208')) x(a, n, c)
+WHERE d.ClientID = 1 AND d.IsOpen;
