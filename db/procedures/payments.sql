@@ -1250,21 +1250,27 @@ LANGUAGE sql AS $$
 $$;
 
 -- (HasConfiguredStage: the first stage of a delinquency process the client links the charge's posting code to, if any; the
--- client's code and name; the charge's delinquency stage and date; the account's most advanced open stage; the owner's language.)
+-- client's code and name; the charge's delinquency stage and date; the account's most advanced open stage; the owner's language; the home and its owner.)
 DROP FUNCTION IF EXISTS LoadOpenDelinquencyChargesByClientAndPC(integer, timestamp, timestamp, text);
 CREATE OR REPLACE FUNCTION LoadOpenDelinquencyChargesByClientAndPC(p_clientid integer, p_from timestamp, p_to timestamp, p_pcfilter text)
 RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, UnitID integer, GroupID integer, AccountNumber varchar, TAcctID integer, TacctName varchar,
                PostingCodeID integer, PostingCode varchar, CostCenterID integer, PostingDate timestamp, Description varchar, Amount numeric(19,4), Balance numeric(19,4),
                IsCurrent boolean, DelinquencyID integer, IsInterest boolean, HasConfiguredStage integer, ClientCode varchar, ClientName varchar, StageID integer,
-               MaxDelinquencyStageID integer, MaxDelinquencyStage varchar, MaxDelinquencyStageDisplayOrder integer, LastActionDate timestamp, PreferredLanguage integer)
+               MaxDelinquencyStageID integer, MaxDelinquencyStage varchar, MaxDelinquencyStageDisplayOrder integer, LastActionDate timestamp, PreferredLanguage integer,
+               UnitNumber varchar, LotNumber varchar, Address varchar, GroupName varchar, Homeowner varchar, LastName varchar)
 LANGUAGE plpgsql AS $$
 BEGIN
   RETURN QUERY EXECUTE 'SELECT t.*, (SELECT min(s.StageID) FROM LinkClientPCtoDelinquencyProcess l JOIN DelinquencyStages s ON s.ProcessID = l.DelinquencyProcessID
                                      AND NOT s.IsDeleted WHERE l.ClientID = t.ClientID AND l.PostingCodeID = t.PostingCodeID),
            c.ClientCode::varchar, c.ClientName::varchar, COALESCE(d.StageID, 0), COALESCE(m.StageID, 0), m.StageName::varchar, COALESCE(m.DisplayOrder, 0),
            d.DelinquencyDate, (SELECT ct.PreferredLanguageId FROM LinkContactToUnitAccount lc JOIN Contacts ct ON ct.ContactID = lc.ContactID
-                               WHERE lc.UnitAccountID = t.UnitAccountID ORDER BY lc.IsPrimary DESC, lc.ContactID LIMIT 1)
+                               WHERE lc.UnitAccountID = t.UnitAccountID ORDER BY lc.IsPrimary DESC, lc.ContactID LIMIT 1),
+           u.UnitNumber::varchar, u.LotNumber::varchar, trim(concat_ws('' '', u.Address1, u.Address2))::varchar, g.GroupName::varchar,
+           o.DisplayName::varchar, COALESCE(o.LastName1, o.LastName)::varchar
     FROM payments_open_charges($1, NULL, $2, $3) t JOIN Clients c ON c.ClientID = t.ClientID
+    LEFT JOIN Units u ON u.UnitID = t.UnitID LEFT JOIN Groups g ON g.GroupID = t.GroupID
+    LEFT JOIN LATERAL (SELECT ct.* FROM LinkContactToUnitAccount lo JOIN Contacts ct ON ct.ContactID = lo.ContactID
+                       WHERE lo.UnitAccountID = t.UnitAccountID ORDER BY lo.IsPrimary DESC, lo.ContactID LIMIT 1) o ON true
     LEFT JOIN Delinquencies d ON d.DelinquencyID = t.DelinquencyID AND NOT d.IsDeleted
     LEFT JOIN LATERAL (SELECT s.StageID, s.StageName, s.DisplayOrder FROM Delinquencies x JOIN DelinquencyStages s ON s.StageID = x.StageID
                        WHERE x.UnitAccountID = t.UnitAccountID AND x.TAcctID = t.TAcctID AND COALESCE(x.Closed, 0) = 0 AND NOT x.IsDeleted
@@ -1296,14 +1302,21 @@ LANGUAGE sql AS $$
   ORDER BY ua.AccountNumber, t.TAcctID;
 $$;
 
--- Late fees: each homeowner account's last payment on a transaction account up to a date.
+-- Late fees: each homeowner account's last payment on a transaction account up to a date (none: nulls) and its balance
+-- there then (CurrentBalance).
+DROP FUNCTION IF EXISTS LoadLastPaymentDataByClientByTAcct(integer, timestamp, integer);
 CREATE OR REPLACE FUNCTION LoadLastPaymentDataByClientByTAcct(p_clientid integer, p_todate timestamp, p_tacctid integer)
-RETURNS TABLE (UnitAccountID integer, TAcctID integer, LastPaymentDate timestamp, LastPaymentAmount numeric(19,4))
+RETURNS TABLE (UnitAccountID integer, TAcctID integer, LastPaymentDate timestamp, LastPaymentAmount numeric(19,4), CurrentBalance numeric(19,4))
 LANGUAGE sql AS $$
-  SELECT DISTINCT ON (t.UnitAccountID) t.UnitAccountID, t.TAcctID, t.PostingDate, -t.Amount
-  FROM ARTransactions t WHERE t.ClientID = p_clientid AND t.TAcctID = p_tacctid AND t.Amount < 0 AND t.PostingDate <= COALESCE(p_todate, 'infinity')
-    AND NOT COALESCE(t.IsDeleted, false) AND NOT COALESCE(t.Reversed, false)
-  ORDER BY t.UnitAccountID, t.PostingDate DESC, t.ARTransactionID DESC;
+  SELECT b.UnitAccountID, p_tacctid, lp.PostingDate, -lp.Amount, b.Balance
+  FROM (SELECT t.UnitAccountID, sum(t.Amount)::numeric(19,4) AS Balance FROM ARTransactions t
+        WHERE t.ClientID = p_clientid AND t.TAcctID = p_tacctid AND t.PostingDate <= COALESCE(p_todate, 'infinity') AND NOT COALESCE(t.IsDeleted, false)
+        GROUP BY t.UnitAccountID) b
+  LEFT JOIN LATERAL (SELECT t.PostingDate, t.Amount FROM ARTransactions t
+                     WHERE t.UnitAccountID = b.UnitAccountID AND t.TAcctID = p_tacctid AND t.Amount < 0 AND t.PostingDate <= COALESCE(p_todate, 'infinity')
+                       AND NOT COALESCE(t.IsDeleted, false) AND NOT COALESCE(t.Reversed, false)
+                     ORDER BY t.PostingDate DESC, t.ARTransactionID DESC LIMIT 1) lp ON true
+  ORDER BY b.UnitAccountID;
 $$;
 
 -- Late-fee exceptions of a client's accounts, and of one account (ucLateFeeExceptions).

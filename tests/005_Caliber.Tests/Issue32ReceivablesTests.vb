@@ -176,4 +176,24 @@ Public Class Issue32ReceivablesTests
                     End Using
                 End Sub)
     End Sub
+
+    ' Delinquency (frmMain, Run Delinquency Process): once the payments are applied, the sample
+    ' process of Willow Creek finds the two homes that owe (WCH-0002, WCH-0003), each at its first
+    ' stage.
+    <Fact>
+    Public Sub DelinquencyRun_FindsTheTwoHomesThatOwe()
+        Caliber.Globals.gCore.LoadStubs()
+        Dim stages As New ArrayList
+        Dim ds As New DataSet, er As String = "", applied As Integer
+        Assert.True(New BelteLin.ARAutomation(SharedObjects.Globals.gUsr).RunAutoApplicationOfPaymentsBatched(1, New Date(2000, 1, 1), applied, 0, False, mDB.Data.ConnectionString,
+                                                                                                           mDB.Data.URL, mDB.Data.ConnectionType, True, er), er)
+        Assert.True(mDB.Data.SelectFill("SELECT StageID FROM DelinquencyStages", "S", ds, er), er)
+        For Each r As DataRow In ds.Tables("S").Rows : stages.Add(CInt(r(0))) : Next
+        Dim list As New ArrayList
+        Assert.True(New Caliber.DelinquencyProcessing(SharedObjects.Globals.gUsr).RunDelinquencyProcess(New ArrayList From {1}, stages, ds, New Date(2026, 3, 1), New Date(2026, 3, 1), list, False,
+                                                                                                        AlmeVo.Enums.DelinquencyListSortTypes.accountnumber, True, False, New List(Of Integer) From {1, 2}, False, er), er)
+        Dim units = list.Cast(Of Delinquency.ClientDelinquencyUnits)().SelectMany(Function(c) c.Cast(Of Delinquency.DelinquencyUnitItems)())
+        Assert.Equal({2, 3}, units.Select(Function(u) u.UnitAccountID).OrderBy(Function(i) i).ToArray())
+        Assert.All(units, Sub(u) Assert.Equal("Reminder", Assert.Single(u.NewDelinquencyItems.Cast(Of Delinquency.DelinquencyUnit)()).StageName))
+    End Sub
 End Class
