@@ -134,24 +134,30 @@ namespace System.Data.OleDb
             return cmd;
         }
 
-        private static readonly System.Collections.Concurrent.ConcurrentDictionary<string, bool> KnownProcedures = new System.Collections.Concurrent.ConcurrentDictionary<string, bool>();
+        private static readonly System.Collections.Concurrent.ConcurrentDictionary<string, IList<TSqlToPostgres.Overload>> KnownProcedures = new System.Collections.Concurrent.ConcurrentDictionary<string, IList<TSqlToPostgres.Overload>>();
 
-        /// <summary>Whether the database holds a function of that name (the data host's stored
-        /// procedures are PostgreSQL functions). Only found names are remembered.</summary>
-        private bool ProcedureExists(string name)
+        /// <summary>The overloads of the function of that name that the database holds (the data host's
+        /// stored procedures are PostgreSQL functions); none when it holds none. Only found names are remembered.</summary>
+        private IList<TSqlToPostgres.Overload> ProcedureExists(string name)
         {
             var key = _cn.ConnectionString + "|" + name;
-            if (KnownProcedures.ContainsKey(key)) return true;
+            if (KnownProcedures.TryGetValue(key, out var known)) return known;
             var dot = name.LastIndexOf('.');
-            using (var cmd = new NpgsqlCommand("SELECT EXISTS (SELECT 1 FROM pg_proc p JOIN pg_namespace n ON n.oid = p.pronamespace " +
-                                               "WHERE p.proname = @n AND (@s = '' AND n.nspname = ANY (current_schemas(false)) OR n.nspname = @s))", _cn))
+            var overloads = new List<TSqlToPostgres.Overload>();
+            using (var cmd = new NpgsqlCommand("SELECT (p.pronargs - p.pronargdefaults)::int, p.pronargs::int, COALESCE(ARRAY(SELECT lower(a) FROM unnest(p.proargnames, p.proargmodes) " +
+                                               "WITH ORDINALITY u(a, m, k) WHERE m IS NULL OR m IN ('i', 'b', 'v') ORDER BY k), '{}'), " +
+                                               "ARRAY(SELECT t = 'boolean'::regtype FROM unnest(p.proargtypes::oid[]) WITH ORDINALITY u(t, k) ORDER BY k) " +
+                                               "FROM pg_proc p JOIN pg_namespace n ON n.oid = p.pronamespace " +
+                                               "WHERE p.proname = @n AND (@s = '' AND n.nspname = ANY (current_schemas(false)) OR n.nspname = @s)", _cn))
             {
                 cmd.Parameters.AddWithValue("n", name.Substring(dot + 1));
                 cmd.Parameters.AddWithValue("s", dot < 0 ? "" : name.Substring(0, dot));
-                if (!(bool)cmd.ExecuteScalar()) return false;
+                using (var r = cmd.ExecuteReader())
+                    while (r.Read())
+                        overloads.Add(new TSqlToPostgres.Overload { Least = r.GetInt32(0), Most = r.GetInt32(1), Names = r.GetFieldValue<string[]>(2), Bits = r.GetFieldValue<bool[]>(3) });
             }
-            KnownProcedures[key] = true;
-            return true;
+            if (overloads.Count > 0) KnownProcedures[key] = overloads;
+            return overloads;
         }
 
         private static void AssignOutputs(DbDataReader r, List<OleDbParameter> outputs)

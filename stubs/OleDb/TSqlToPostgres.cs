@@ -9,7 +9,7 @@
 //   LEN( -> length(; SET XACT_ABORT/NOCOUNT ON|OFF -> dropped; @@IDENTITY and SCOPE_IDENTITY() -> lastval(); CONVERT(type, x[, style]) ->
 //   CAST(x AS type) (a date style to text through to_char); SELECT [DISTINCT] TOP n ... -> SELECT ... LIMIT n;
 //   EXEC name a, @p = b -> SELECT * FROM name(a, p => b), also a text that starts with a bare (or bracketed)
-//   procedure name. A procedure that the database does not hold fails the call as SQL Server does
+//   procedure name; an argument for a boolean parameter -> (a)::boolean (a bit takes 1/0). A procedure that the database does not hold fails the call as SQL Server does
 //   (OleDbException "Could not find stored procedure 'Name'.").
 using System;
 using System.Collections.Generic;
@@ -58,8 +58,8 @@ namespace System.Data.OleDb
             ["111"] = "YYYY/MM/DD", ["112"] = "YYYYMMDD", ["120"] = "YYYY-MM-DD HH24:MI:SS", ["23"] = "YYYY-MM-DD"
         };
 
-        /// <summary>The command text as PostgreSQL runs it. procedureExists tells whether the database holds a procedure.</summary>
-        public static string Rewrite(string tsql, Func<string, bool> procedureExists)
+        /// <summary>The command text as PostgreSQL runs it. procedureExists gives a procedure's overloads (none: the database does not hold it).</summary>
+        public static string Rewrite(string tsql, Func<string, IList<Overload>> procedureExists)
         {
             if (string.IsNullOrWhiteSpace(tsql)) return tsql ?? "";
             var t = Tokenize(tsql);
@@ -73,13 +73,28 @@ namespace System.Data.OleDb
         /// <summary>How a stored procedure call is sent: a set-returning function call with the input parameters in order.
         /// PostgreSQL takes at most 100 arguments: a call with more hands them over as one text array
         /// (the function declares VARIADIC text[] and casts each element).</summary>
-        public static string ProcedureCall(string name, string[] argumentNames, Func<string, bool> procedureExists)
+        public static string ProcedureCall(string name, string[] argumentNames, Func<string, IList<Overload>> procedureExists)
         {
             var n = ProcedureName(name);
-            if (!procedureExists(n)) throw NotFound(name);
+            var overloads = procedureExists(n);
+            if (overloads.Count == 0) throw NotFound(name);
             if (argumentNames.Length > MaxArguments)
                 return "SELECT * FROM " + n + "(VARIADIC ARRAY[" + string.Join(", ", argumentNames.Select(a => a + "::text")) + "])";
-            return "SELECT * FROM " + n + "(" + string.Join(", ", argumentNames) + ")";
+            return "SELECT * FROM " + n + "(" + string.Join(", ", argumentNames.Select((a, i) => Bit(overloads, argumentNames.Length, i, null, a))) + ")";
+        }
+
+        /// <summary>One overload of a procedure as the database holds it: the least and most arguments
+        /// it takes, its parameters' names (lower case) and which of them are boolean (a bit).</summary>
+        public sealed class Overload { public int Least, Most; public string[] Names; public bool[] Bits; }
+
+        /// <summary>SQL Server takes 0/1 (any number) for a bit parameter, PostgreSQL a boolean alone: an
+        /// argument in the place (or under the name) of a boolean parameter in each overload that the
+        /// call fits is cast to boolean.</summary>
+        private static string Bit(IList<Overload> overloads, int count, int position, string name, string argument)
+        {
+            var fits = overloads.Where(o => count >= o.Least && count <= o.Most).ToList();
+            bool bit = fits.Count > 0 && fits.All(o => { int i = name == null ? position : Array.IndexOf(o.Names, name); return i >= 0 && i < o.Bits.Length && o.Bits[i]; });
+            return bit ? "(" + argument + ")::boolean" : argument;
         }
 
         /// <summary>The most arguments a PostgreSQL function takes.</summary>
@@ -305,7 +320,7 @@ namespace System.Data.OleDb
         }
 
         /// <summary>EXEC [@r =] name args -> SELECT * FROM name(args), also for a text that starts with a procedure's name.</summary>
-        private static void Execs(List<Tok> t, Func<string, bool> procedureExists)
+        private static void Execs(List<Tok> t, Func<string, IList<Overload>> procedureExists)
         {
             int depth = 0;
             bool statementStart = true;
@@ -330,7 +345,8 @@ namespace System.Data.OleDb
                     nameEnd = Next(t, Next(t, nameEnd + 1) + 1);
                 var written = string.Concat(t.Skip(n).Take(nameEnd - n + 1).Select(y => y.Written));
                 var name = ProcedureName(written);
-                if (!procedureExists(name)) throw NotFound(written);
+                var overloads = procedureExists(name);
+                if (overloads.Count == 0) throw NotFound(written);
 
                 // The arguments run to ';', the end, or the next statement at this level.
                 var args = new List<List<Tok>> { new List<Tok>() };
@@ -347,15 +363,19 @@ namespace System.Data.OleDb
                 while (end > nameEnd + 1 && t[end - 1].Kind == K.Space) end--;
 
                 var parts = new List<string>();
+                int count = args.Count(a => Next(a, 0) < a.Count);
                 foreach (var a in args)
                 {
                     var sig = a.Where(y => !y.Is("OUTPUT") && !y.Is("OUT")).ToList();
                     int f = Next(sig, 0), eq = Next(sig, f + 1);
                     if (f >= sig.Count) continue;
                     if (sig[f].Kind == K.Var && eq < sig.Count && sig[eq].IsSym("="))
-                        parts.Add(sig[f].Text.TrimStart('@').ToLowerInvariant() + " => " + string.Concat(sig.Skip(eq + 1).Select(y => y.Text)).Trim());
+                    {
+                        var p = sig[f].Text.TrimStart('@').ToLowerInvariant();
+                        parts.Add(p + " => " + Bit(overloads, count, -1, p, string.Concat(sig.Skip(eq + 1).Select(y => y.Text)).Trim()));
+                    }
                     else
-                        parts.Add(string.Concat(sig.Select(y => y.Text)).Trim());
+                        parts.Add(Bit(overloads, count, parts.Count, null, string.Concat(sig.Select(y => y.Text)).Trim()));
                 }
                 string call = "SELECT * FROM " + name + "(" + string.Join(", ", parts) + ")";
                 // The next statement may follow without ';' in T-SQL, not in PostgreSQL.
