@@ -11,15 +11,16 @@ Public Class DJDataGridViewRow
     ''' <summary>
     ''' CellContent is stored before the casts, so it is kept even if they or CreateRow throw. Every
     ''' exception is swallowed. obj is a DJDataGridView (or a plain DataGridView, whose row cells
-    ''' are made here) and obj2 an Object array.
+    ''' are made here) and obj2 an Object array, or one value: a row of one cell.
     ''' </summary>
     Public Sub CreateCells(ByVal obj As Object, ByVal obj2 As Object)
         Try
             mCellContent = obj2
+            Dim values As Object() = If(TypeOf obj2 Is Object(), CType(obj2, Object()), New Object() {obj2})
             If TypeOf obj Is DJDataGridView Then
-                CType(obj, DJDataGridView).CreateRow(CType(obj2, Object()), Me)
+                CType(obj, DJDataGridView).CreateRow(values, Me)
             Else
-                MyBase.CreateCells(CType(obj, DataGridView), CType(obj2, Object()))
+                MyBase.CreateCells(CType(obj, DataGridView), values)
             End If
         Catch ex As System.Exception
         End Try

@@ -2098,7 +2098,8 @@ Public Class Enums
         States_Edit = Modified
         Update = Modified
         States_NewRecord = [New]
-        Save = 4
+        ' frmUsers saves a record that tsbNew set to States_NewRecord as a new one.
+        Save = [New]
     ' Names the 005 (Caliber) files use.
     addState = Creating
     editState = Edit
