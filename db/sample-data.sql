@@ -645,3 +645,36 @@ SELECT InvoiceID, '2026-02-01', 'February grounds maintenance', 1, 300, 300, 8, 
 -- ClientCloner's copy of a client makes it (the contacts query joins ClientDetails cd; the homeowner field codes'
 -- sources above name its cn the contact, u its home, ua its account).
 INSERT INTO ClientDetails (ClientID) SELECT c.ClientID FROM Clients c WHERE NOT EXISTS (SELECT 1 FROM ClientDetails d WHERE d.ClientID = c.ClientID);
+
+-- Shell and admin (issue 31): the categories of the version's changes and two changes of each; where the
+-- user roles' tree files the role properties; three letter templates (Usage: the bits of their usages);
+-- the languages homeowners may prefer; two web portal payment providers; a second user beside the manager in the Users
+-- list (which leaves out employee 2, the program's own administrator).
+INSERT INTO Employees (FirstName, LastName, Email, DivisionID, RoleID, Title, Phone) VALUES ('Grace', 'Hill', 'grace.hill@example.com', 1, 2, 'Community Manager', '555-0103');
+INSERT INTO DivisionEmployeeAssignments (DivisionID, EmployeeID) SELECT 1, e.EmployeeID FROM Employees e WHERE e.Email = 'grace.hill@example.com';
+INSERT INTO Logins (Username, Password, UserType, RefID) SELECT 'ghill', 'VbcyS5ZHgvfcyhEZiYQ16g==', 0, e.EmployeeID FROM Employees e WHERE e.Email = 'grace.hill@example.com';
+INSERT INTO VersionChangeCategories (VCategory) VALUES ('New Features'), ('Fixes');
+INSERT INTO VersionChanges (VersionID, ChangeText, ChangeDate, VCategoryID)
+SELECT v.VersionID, x.t, v.VersionDate, c.VCategoryID FROM Versions v, (VALUES ('Search by block', 'New Features'), ('Owner search toolbox', 'New Features'),
+  ('Statements total the late fees', 'Fixes'), ('Deposit slips print the bank', 'Fixes')) x(t, c) JOIN VersionChangeCategories c ON c.VCategory = x.c
+WHERE v.VersionNumber = '1.0.0';
+UPDATE RoleProperties SET CategoryID = CASE WHEN RolePropertyName ILIKE '%invoice%' OR RolePropertyName ILIKE '%payee%' THEN 6
+  WHEN RolePropertyName ILIKE 'AR %' OR RolePropertyName ILIKE '%AR Entry%' THEN 7 WHEN RolePropertyName ILIKE '%delinquen%' THEN 10
+  WHEN RolePropertyName ILIKE '%architectural%' THEN 11 WHEN RolePropertyName ILIKE '%escrow%' THEN 12 ELSE 0 END;
+INSERT INTO Templates (Name, Type, IsRTF, Usage, InMailMatrix, CreatedBy) VALUES
+  ('Fence Violation Notice', 0, true, 1, false, 1), ('Late Payment Reminder', 0, true, 4 + 8, false, 1), ('Welcome Letter', 0, true, 8, false, 1);
+INSERT INTO Languages (Name, ShowOrder, Available) VALUES ('English', 1, true), ('Spanish', 2, true), ('French', 3, false), ('Vietnamese', 4, false);
+INSERT INTO CaliberWebPaymentProviders (ProviderName, URL, OptionLabel, IsDefault, Active, DisplayOrder, NewCustomerLink) VALUES
+  ('Caliber Payment Gateway', 'https://pay.example.com/', 'Pay online', true, true, 1, 'https://pay.example.com/signup'),
+  ('Lakeside Bank Bill Pay', 'https://bank.example.com/', 'Bank bill pay', false, true, 2, 'https://bank.example.com/new');
+-- The web portal's directory listing tab shows (frmCaliberWebMaster, frmCaliberWebClient read this setting).
+INSERT INTO Settings (SettingName, SettingValue) VALUES ('ShowDirectoryListing', 'True');
+-- The company's directory listing defaults (ClientID 0) of client contacts (25) and homeowner contacts (24).
+INSERT INTO DirectoryListingOptions (ClientID, ClientContactGroupID, ListingObjectType, Show, Name, Title, Phone, Email, PrimaryOwner, UnitAddress,
+  UnitAddressOneLine, ColumnOrder, OrderBy) VALUES
+  (0, 0, 25, true, true, true, true, true, false, false, false, 'name|title|phone|email', 'name'),
+  (0, 0, 24, true, true, false, true, true, true, true, true, 'name|unitaddress|phone|email', 'lastname');
+-- Two notes on Willow Creek HOA's record, by two users.
+INSERT INTO Notes (RefType, RefID, Type, Note, NoteDate, InternalViewOnly, BoardMembersOK, AuthorID)
+SELECT 1, 1, 2, x.n, x.d::timestamp, false, true, e.EmployeeID FROM (VALUES ('Board asked for a pool fence quote', '2026-02-10', 'maria.lopez@example.com'),
+  ('Quote sent to the board', '2026-02-12', 'grace.hill@example.com')) x(n, d, m) JOIN Employees e ON e.Email = x.m;

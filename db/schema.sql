@@ -24,6 +24,8 @@ BEGIN
 END $$;
 -- A bit column takes 1/0 on INSERT and UPDATE (SET IsDeleted = 1).
 UPDATE pg_cast SET castcontext = 'a' WHERE castsource = 'integer'::regtype AND casttarget = 'boolean'::regtype;
+-- POWER of two integers is an integer (T-SQL gives the first argument's type), so it goes into '&'.
+CREATE OR REPLACE FUNCTION power(integer, integer) RETURNS integer LANGUAGE sql IMMUTABLE AS 'SELECT pg_catalog.power($1, $2)::integer';
 
 -- Settings: name/value pairs (GetSettingValue, LoadSettingValue, SetSettingValue, GetCaliberVersion).
 CREATE TABLE IF NOT EXISTS Settings (
@@ -55,7 +57,8 @@ CREATE TABLE IF NOT EXISTS RoleProperties (
   RolePropertyName varchar(100) NOT NULL,
   Description text,
   AccountingFunction boolean NOT NULL DEFAULT false,
-  ExpressOnly boolean NOT NULL DEFAULT false
+  ExpressOnly boolean NOT NULL DEFAULT false,
+  CategoryID integer NOT NULL DEFAULT 0
 );
 
 CREATE TABLE IF NOT EXISTS RoleToRolePropertiesLookup (
@@ -196,13 +199,18 @@ CREATE TABLE IF NOT EXISTS MgmtCoSettings (
   UseiColligoIntegration boolean DEFAULT false,
   iColligoAlwaysGenerateNewMatters boolean DEFAULT false,
   APAutomation_EnableAPApproval boolean DEFAULT false,
-  APAutomation_APApprovalDate timestamp,
+  APAutomation_APApprovalDate integer,
   APAutomation_EnableManagerApproval boolean DEFAULT false,
-  APAutomation_ManagerApprovalDate timestamp,
+  APAutomation_ManagerApprovalDate integer,
   APAutomation_EnablePostToGL boolean DEFAULT false,
-  APAutomation_PostToGLDate timestamp,
+  APAutomation_PostToGLDate integer,
   UseResaleDocs boolean,
   BeneficialOwner varchar,
+  DisableAlerts boolean DEFAULT false,
+  CalPortalHeader text,
+  PreviewPartner boolean DEFAULT false,
+  DateCreated timestamp DEFAULT LOCALTIMESTAMP,
+  LastModified timestamp,
   IsDeleted boolean NOT NULL DEFAULT false
 );
 
@@ -1372,6 +1380,8 @@ CREATE TABLE IF NOT EXISTS MailingMatrixItems (
   EnabledBitMask integer NOT NULL DEFAULT 3,
   DefaultBitMask integer NOT NULL DEFAULT 1,
   DisplayOrder integer NOT NULL DEFAULT 0,
+  MakeMailMandatory integer NOT NULL DEFAULT 0,
+  TemplateID integer,
   IsDeleted boolean NOT NULL DEFAULT false
 );
 
@@ -2611,6 +2621,12 @@ CREATE TABLE IF NOT EXISTS VersionChanges (
   VCategoryID integer,
   IsDeleted boolean NOT NULL DEFAULT false
 );
+-- The categories that a version's changes are grouped under (VCategoryID).
+CREATE TABLE IF NOT EXISTS VersionChangeCategories (
+  VCategoryID serial PRIMARY KEY,
+  VCategory varchar(100),
+  IsDeleted boolean NOT NULL DEFAULT false
+);
 
 CREATE TABLE IF NOT EXISTS ViolationMonitoredReasons (
   ReasonID serial PRIMARY KEY,
@@ -3165,7 +3181,10 @@ CREATE TABLE IF NOT EXISTS CaliberWebPaymentProviders (
   URL varchar(255),
   TenDigitAccountNumbers boolean NOT NULL DEFAULT false,
   OptionLabel varchar(100),
-  IsDefault boolean NOT NULL DEFAULT false
+  IsDefault boolean NOT NULL DEFAULT false,
+  Active boolean NOT NULL DEFAULT true,
+  DisplayOrder integer NOT NULL DEFAULT 0,
+  NewCustomerLink varchar(255)
 );
 CREATE TABLE IF NOT EXISTS CaliberWebProviderFields (
   FieldID serial PRIMARY KEY,
@@ -3247,15 +3266,6 @@ CREATE TABLE IF NOT EXISTS WebLinks (
 );
 
 -- The mailing matrix: each kind of correspondence with its default and enabled ways, and the defaults by kind of contact.
-CREATE TABLE IF NOT EXISTS MailingMatrixDefaults (
-  MailingMatrixID serial PRIMARY KEY,
-  Correspondence varchar(400),
-  DefaultBitMask integer NOT NULL DEFAULT 0,
-  EnabledBitMask integer NOT NULL DEFAULT 0,
-  MakeMailMandatory integer NOT NULL DEFAULT 0,
-  TemplateID integer,
-  UserType integer
-);
 CREATE TABLE IF NOT EXISTS ContactMailMatrixDefaults (
   ID serial PRIMARY KEY,
   CorrespondenceTypeID integer,

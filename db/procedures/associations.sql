@@ -1071,11 +1071,13 @@ RETURNS TABLE (NSFFee numeric) LANGUAGE sql STABLE AS $$
   SELECT COALESCE(NULLIF(c.NSFFee, 0), (SELECT m.NSFFee FROM MgmtCoSettings m LIMIT 1), 0) FROM Clients c WHERE c.ClientID = $1
 $$;
 
--- The templates of a usage type.
+-- "EXEC LoadTemplates <usage>" -> the templates whose Usage mask holds that usage's bit (2^usage); -1: every template.
 CREATE OR REPLACE FUNCTION LoadTemplates(UsageType integer)
 RETURNS TABLE (TemplateID integer, Name varchar, UsageType integer, ClientID integer)
 LANGUAGE sql STABLE AS $$
-  SELECT t.TemplateID, t.Name, t.UsageType, t.ClientID FROM Templates t WHERE NOT t.IsDeleted AND (t.UsageType = $1 OR $1 IS NULL) ORDER BY t.Name
+  SELECT t.TemplateID, t.Name, t.UsageType, t.ClientID FROM Templates t
+  WHERE NOT t.IsDeleted AND CASE WHEN $1 IS NULL OR $1 < 0 THEN true WHEN t.Usage IS NULL THEN t.UsageType = $1 ELSE t.Usage & (1 << $1) <> 0 END
+  ORDER BY t.Name
 $$;
 
 -- The bank of the association's statement (its first active bank account's bank).

@@ -1982,15 +1982,17 @@ BEGIN
   END IF;
 END $$;
 
--- MgmtCo: "savemgmtcosettings" adds or changes a row of MgmtCoSettings.
-CREATE OR REPLACE FUNCTION savemgmtcosettings(p_mgmtcoid integer, p_customerid integer, p_name varchar, p_address1 varchar, p_address2 varchar, p_city varchar, p_state varchar, p_zipcode varchar, p_country varchar, p_phone varchar, p_fax varchar, p_statementfrequency integer, p_statementday integer, p_statementlateday integer, p_statementlatefee numeric, p_statementlatefeepercentage numeric, p_statementlatefeetype integer, p_statementzerobalance boolean, p_statementach boolean, p_statementdelinquent boolean, p_statementcombinetaccts boolean, p_statementgroupsubtotal boolean, p_statementnote text, p_achstatementnote text, p_accountnumbersetting integer, p_accountnumberusedelimiter boolean, p_accountnumberusesuffix boolean, p_accountnumberminlength integer, p_periodclosingtype integer, p_maintenancecompany boolean, p_defaultsalestaxonlabor boolean, p_salestaxcode varchar, p_usepaylease boolean, p_payleasemgmtcoid varchar, p_enablecentraldisbursing boolean, p_postinglimitdays integer, p_usecaliberweb2 boolean, p_useresaledocs boolean, p_apglsettingid varchar, p_enablethirdpartyvendorpayments boolean, p_enabledelinquencyinterest boolean, p_trackvendorinsurance boolean, p_noinsuranceisexpired boolean, p_usewordprintdialog boolean, p_apappendlongdesc boolean, p_doublenames boolean, p_userental boolean, p_useofficialaddress boolean, p_abbreviatestub boolean, p_assignusersbasedoncostcenters boolean, p_useicolligointegration boolean, p_icolligoalwaysgeneratenewmatters boolean, p_nsffee numeric, p_autofines boolean, p_logolastchangedate timestamp, p_promptforvendorrating boolean, p_website text, p_beneficialowner varchar, p_enablesendletteronclose boolean, p_sendstatementsallprimary boolean, p_includeqrcodestatements boolean, p_allowveltalixpayautomation boolean, p_allowavidpayautomation boolean, p_apautomation_enableposttogl boolean, p_apautomation_posttogldate integer, p_apautomation_enableapapproval boolean, p_apautomation_apapprovaldate integer, p_apautomation_enablemanagerapproval boolean, p_apautomation_managerapprovaldate integer) RETURNS void
+-- MgmtCo: "savemgmtcosettings" adds or changes a row of MgmtCoSettings -> its MgmtCoID.
+DROP FUNCTION IF EXISTS savemgmtcosettings;
+CREATE OR REPLACE FUNCTION savemgmtcosettings(p_mgmtcoid integer, p_customerid integer, p_name varchar, p_address1 varchar, p_address2 varchar, p_city varchar, p_state varchar, p_zipcode varchar, p_country varchar, p_phone varchar, p_fax varchar, p_statementfrequency integer, p_statementday integer, p_statementlateday integer, p_statementlatefee numeric, p_statementlatefeepercentage numeric, p_statementlatefeetype integer, p_statementzerobalance boolean, p_statementach boolean, p_statementdelinquent boolean, p_statementcombinetaccts boolean, p_statementgroupsubtotal boolean, p_statementnote text, p_achstatementnote text, p_accountnumbersetting integer, p_accountnumberusedelimiter boolean, p_accountnumberusesuffix boolean, p_accountnumberminlength integer, p_periodclosingtype integer, p_maintenancecompany boolean, p_defaultsalestaxonlabor boolean, p_salestaxcode varchar, p_usepaylease boolean, p_payleasemgmtcoid varchar, p_enablecentraldisbursing boolean, p_postinglimitdays integer, p_usecaliberweb2 boolean, p_useresaledocs boolean, p_apglsettingid varchar, p_enablethirdpartyvendorpayments boolean, p_enabledelinquencyinterest boolean, p_trackvendorinsurance boolean, p_noinsuranceisexpired boolean, p_usewordprintdialog boolean, p_apappendlongdesc boolean, p_doublenames boolean, p_userental boolean, p_useofficialaddress boolean, p_abbreviatestub boolean, p_assignusersbasedoncostcenters boolean, p_useicolligointegration boolean, p_icolligoalwaysgeneratenewmatters boolean, p_nsffee numeric, p_autofines boolean, p_logolastchangedate timestamp, p_promptforvendorrating boolean, p_website text, p_beneficialowner varchar, p_enablesendletteronclose boolean, p_sendstatementsallprimary boolean, p_includeqrcodestatements boolean, p_allowveltalixpayautomation boolean, p_allowavidpayautomation boolean, p_apautomation_enableposttogl boolean, p_apautomation_posttogldate integer, p_apautomation_enableapapproval boolean, p_apautomation_apapprovaldate integer, p_apautomation_enablemanagerapproval boolean, p_apautomation_managerapprovaldate integer, OUT NewID integer)
 LANGUAGE plpgsql AS $$
 BEGIN
   IF coalesce(p_mgmtcoid, 0) > 0 THEN
-    UPDATE MgmtCoSettings SET CustomerID = p_customerid, Name = p_name, Address1 = p_address1, Address2 = p_address2, City = p_city, State = p_state, ZipCode = p_zipcode, Country = p_country, Phone = p_phone, Fax = p_fax, StatementFrequency = p_statementfrequency, StatementDay = p_statementday, StatementLateDay = p_statementlateday, StatementLateFee = p_statementlatefee, StatementLateFeePercentage = p_statementlatefeepercentage, StatementLateFeeType = p_statementlatefeetype, StatementZeroBalance = p_statementzerobalance, StatementACH = p_statementach, StatementDelinquent = p_statementdelinquent, StatementCombineTAccts = p_statementcombinetaccts, StatementGroupSubTotal = p_statementgroupsubtotal, StatementNote = p_statementnote, ACHStatementNote = p_achstatementnote, AccountNumberSetting = p_accountnumbersetting, AccountNumberUseDelimiter = p_accountnumberusedelimiter, AccountNumberUseSuffix = p_accountnumberusesuffix, AccountNumberMinLength = p_accountnumberminlength, PeriodClosingType = p_periodclosingtype, MaintenanceCompany = p_maintenancecompany, DefaultSalesTaxOnLabor = p_defaultsalestaxonlabor, SalesTaxCode = p_salestaxcode, UsePaylease = p_usepaylease, PayleaseMgmtCoID = p_payleasemgmtcoid, EnableCentralDisbursing = p_enablecentraldisbursing, PostingLimitDays = p_postinglimitdays, UseCaliberWeb2 = p_usecaliberweb2, UseResaleDocs = p_useresaledocs, APGLSettingID = p_apglsettingid, EnableThirdPartyVendorPayments = p_enablethirdpartyvendorpayments, EnableDelinquencyInterest = p_enabledelinquencyinterest, TrackVendorInsurance = p_trackvendorinsurance, NoInsuranceIsExpired = p_noinsuranceisexpired, UseWordPrintDialog = p_usewordprintdialog, APAppendLongDesc = p_apappendlongdesc, DoubleNames = p_doublenames, UseRental = p_userental, UseOfficialAddress = p_useofficialaddress, AbbreviateStub = p_abbreviatestub, AssignUsersBasedOnCostCenters = p_assignusersbasedoncostcenters, UseiColligoIntegration = p_useicolligointegration, iColligoAlwaysGenerateNewMatters = p_icolligoalwaysgeneratenewmatters, NSFFee = p_nsffee, AutoFines = p_autofines, LogoLastChangeDate = p_logolastchangedate, PromptForVendorRating = p_promptforvendorrating, Website = p_website, BeneficialOwner = p_beneficialowner, EnableSendLetterOnClose = p_enablesendletteronclose, SendStatementsAllPrimary = p_sendstatementsallprimary, IncludeQRCodeStatements = p_includeqrcodestatements, AllowVeltalixPayAutomation = p_allowveltalixpayautomation, AllowAvidPayAutomation = p_allowavidpayautomation, APAutomation_EnablePostToGL = p_apautomation_enableposttogl, APAutomation_PostToGLDate = p_apautomation_posttogldate, APAutomation_EnableAPApproval = p_apautomation_enableapapproval, APAutomation_APApprovalDate = p_apautomation_apapprovaldate, APAutomation_EnableManagerApproval = p_apautomation_enablemanagerapproval, APAutomation_ManagerApprovalDate = p_apautomation_managerapprovaldate WHERE MgmtCoID = p_mgmtcoid;
+    UPDATE MgmtCoSettings SET CustomerID = p_customerid, Name = p_name, Address1 = p_address1, Address2 = p_address2, City = p_city, State = p_state, ZipCode = p_zipcode, Country = p_country, Phone = p_phone, Fax = p_fax, StatementFrequency = p_statementfrequency, StatementDay = p_statementday, StatementLateDay = p_statementlateday, StatementLateFee = p_statementlatefee, StatementLateFeePercentage = p_statementlatefeepercentage, StatementLateFeeType = p_statementlatefeetype, StatementZeroBalance = p_statementzerobalance, StatementACH = p_statementach, StatementDelinquent = p_statementdelinquent, StatementCombineTAccts = p_statementcombinetaccts, StatementGroupSubTotal = p_statementgroupsubtotal, StatementNote = p_statementnote, ACHStatementNote = p_achstatementnote, AccountNumberSetting = p_accountnumbersetting, AccountNumberUseDelimiter = p_accountnumberusedelimiter, AccountNumberUseSuffix = p_accountnumberusesuffix, AccountNumberMinLength = p_accountnumberminlength, PeriodClosingType = p_periodclosingtype, MaintenanceCompany = p_maintenancecompany, DefaultSalesTaxOnLabor = p_defaultsalestaxonlabor, SalesTaxCode = p_salestaxcode, UsePaylease = p_usepaylease, PayleaseMgmtCoID = p_payleasemgmtcoid, EnableCentralDisbursing = p_enablecentraldisbursing, PostingLimitDays = p_postinglimitdays, UseCaliberWeb2 = p_usecaliberweb2, UseResaleDocs = p_useresaledocs, APGLSettingID = p_apglsettingid, EnableThirdPartyVendorPayments = p_enablethirdpartyvendorpayments, EnableDelinquencyInterest = p_enabledelinquencyinterest, TrackVendorInsurance = p_trackvendorinsurance, NoInsuranceIsExpired = p_noinsuranceisexpired, UseWordPrintDialog = p_usewordprintdialog, APAppendLongDesc = p_apappendlongdesc, DoubleNames = p_doublenames, UseRental = p_userental, UseOfficialAddress = p_useofficialaddress, AbbreviateStub = p_abbreviatestub, AssignUsersBasedOnCostCenters = p_assignusersbasedoncostcenters, UseiColligoIntegration = p_useicolligointegration, iColligoAlwaysGenerateNewMatters = p_icolligoalwaysgeneratenewmatters, NSFFee = p_nsffee, AutoFines = p_autofines, LogoLastChangeDate = p_logolastchangedate, PromptForVendorRating = p_promptforvendorrating, Website = p_website, BeneficialOwner = p_beneficialowner, EnableSendLetterOnClose = p_enablesendletteronclose, SendStatementsAllPrimary = p_sendstatementsallprimary, IncludeQRCodeStatements = p_includeqrcodestatements, AllowVeltalixPayAutomation = p_allowveltalixpayautomation, AllowAvidPayAutomation = p_allowavidpayautomation, APAutomation_EnablePostToGL = p_apautomation_enableposttogl, APAutomation_PostToGLDate = p_apautomation_posttogldate, APAutomation_EnableAPApproval = p_apautomation_enableapapproval, APAutomation_APApprovalDate = p_apautomation_apapprovaldate, APAutomation_EnableManagerApproval = p_apautomation_enablemanagerapproval, APAutomation_ManagerApprovalDate = p_apautomation_managerapprovaldate, LastModified = LOCALTIMESTAMP WHERE MgmtCoID = p_mgmtcoid;
+    NewID := p_mgmtcoid;
   ELSE
     INSERT INTO MgmtCoSettings (CustomerID, Name, Address1, Address2, City, State, ZipCode, Country, Phone, Fax, StatementFrequency, StatementDay, StatementLateDay, StatementLateFee, StatementLateFeePercentage, StatementLateFeeType, StatementZeroBalance, StatementACH, StatementDelinquent, StatementCombineTAccts, StatementGroupSubTotal, StatementNote, ACHStatementNote, AccountNumberSetting, AccountNumberUseDelimiter, AccountNumberUseSuffix, AccountNumberMinLength, PeriodClosingType, MaintenanceCompany, DefaultSalesTaxOnLabor, SalesTaxCode, UsePaylease, PayleaseMgmtCoID, EnableCentralDisbursing, PostingLimitDays, UseCaliberWeb2, UseResaleDocs, APGLSettingID, EnableThirdPartyVendorPayments, EnableDelinquencyInterest, TrackVendorInsurance, NoInsuranceIsExpired, UseWordPrintDialog, APAppendLongDesc, DoubleNames, UseRental, UseOfficialAddress, AbbreviateStub, AssignUsersBasedOnCostCenters, UseiColligoIntegration, iColligoAlwaysGenerateNewMatters, NSFFee, AutoFines, LogoLastChangeDate, PromptForVendorRating, Website, BeneficialOwner, EnableSendLetterOnClose, SendStatementsAllPrimary, IncludeQRCodeStatements, AllowVeltalixPayAutomation, AllowAvidPayAutomation, APAutomation_EnablePostToGL, APAutomation_PostToGLDate, APAutomation_EnableAPApproval, APAutomation_APApprovalDate, APAutomation_EnableManagerApproval, APAutomation_ManagerApprovalDate)
-    VALUES (p_customerid, p_name, p_address1, p_address2, p_city, p_state, p_zipcode, p_country, p_phone, p_fax, p_statementfrequency, p_statementday, p_statementlateday, p_statementlatefee, p_statementlatefeepercentage, p_statementlatefeetype, p_statementzerobalance, p_statementach, p_statementdelinquent, p_statementcombinetaccts, p_statementgroupsubtotal, p_statementnote, p_achstatementnote, p_accountnumbersetting, p_accountnumberusedelimiter, p_accountnumberusesuffix, p_accountnumberminlength, p_periodclosingtype, p_maintenancecompany, p_defaultsalestaxonlabor, p_salestaxcode, p_usepaylease, p_payleasemgmtcoid, p_enablecentraldisbursing, p_postinglimitdays, p_usecaliberweb2, p_useresaledocs, p_apglsettingid, p_enablethirdpartyvendorpayments, p_enabledelinquencyinterest, p_trackvendorinsurance, p_noinsuranceisexpired, p_usewordprintdialog, p_apappendlongdesc, p_doublenames, p_userental, p_useofficialaddress, p_abbreviatestub, p_assignusersbasedoncostcenters, p_useicolligointegration, p_icolligoalwaysgeneratenewmatters, p_nsffee, p_autofines, p_logolastchangedate, p_promptforvendorrating, p_website, p_beneficialowner, p_enablesendletteronclose, p_sendstatementsallprimary, p_includeqrcodestatements, p_allowveltalixpayautomation, p_allowavidpayautomation, p_apautomation_enableposttogl, p_apautomation_posttogldate, p_apautomation_enableapapproval, p_apautomation_apapprovaldate, p_apautomation_enablemanagerapproval, p_apautomation_managerapprovaldate);
+    VALUES (p_customerid, p_name, p_address1, p_address2, p_city, p_state, p_zipcode, p_country, p_phone, p_fax, p_statementfrequency, p_statementday, p_statementlateday, p_statementlatefee, p_statementlatefeepercentage, p_statementlatefeetype, p_statementzerobalance, p_statementach, p_statementdelinquent, p_statementcombinetaccts, p_statementgroupsubtotal, p_statementnote, p_achstatementnote, p_accountnumbersetting, p_accountnumberusedelimiter, p_accountnumberusesuffix, p_accountnumberminlength, p_periodclosingtype, p_maintenancecompany, p_defaultsalestaxonlabor, p_salestaxcode, p_usepaylease, p_payleasemgmtcoid, p_enablecentraldisbursing, p_postinglimitdays, p_usecaliberweb2, p_useresaledocs, p_apglsettingid, p_enablethirdpartyvendorpayments, p_enabledelinquencyinterest, p_trackvendorinsurance, p_noinsuranceisexpired, p_usewordprintdialog, p_apappendlongdesc, p_doublenames, p_userental, p_useofficialaddress, p_abbreviatestub, p_assignusersbasedoncostcenters, p_useicolligointegration, p_icolligoalwaysgeneratenewmatters, p_nsffee, p_autofines, p_logolastchangedate, p_promptforvendorrating, p_website, p_beneficialowner, p_enablesendletteronclose, p_sendstatementsallprimary, p_includeqrcodestatements, p_allowveltalixpayautomation, p_allowavidpayautomation, p_apautomation_enableposttogl, p_apautomation_posttogldate, p_apautomation_enableapapproval, p_apautomation_apapprovaldate, p_apautomation_enablemanagerapproval, p_apautomation_managerapprovaldate) RETURNING MgmtCoID INTO NewID;
   END IF;
 END $$;
 
@@ -2023,9 +2025,15 @@ BEGIN
 END $$;
 
 -- Notes: "EXEC LoadNotes <RefType>, <RefID>, <NoteType>" -> the object's notes of the type, newest first.
-CREATE OR REPLACE FUNCTION LoadNotes(p_RefType integer, p_RefID integer, p_NoteType integer) RETURNS SETOF Notes
+-- A note with its author's name (AuthorID: the employee).
+DROP FUNCTION IF EXISTS LoadNotes;
+DROP VIEW IF EXISTS NoteDetail CASCADE;
+CREATE VIEW NoteDetail AS
+  SELECT n.*, (SELECT trim(COALESCE(e.FirstName, '') || ' ' || COALESCE(e.LastName, '')) FROM Employees e WHERE e.EmployeeID = n.AuthorID) AS Author
+  FROM Notes n;
+CREATE OR REPLACE FUNCTION LoadNotes(p_RefType integer, p_RefID integer, p_NoteType integer) RETURNS SETOF NoteDetail
 LANGUAGE sql STABLE AS $$
-  SELECT * FROM Notes n WHERE n.RefType = $1 AND n.RefID = $2 AND (coalesce($3, 0) = 0 OR n.Type = $3) AND NOT n.IsDeleted
+  SELECT * FROM NoteDetail n WHERE n.RefType = $1 AND n.RefID = $2 AND (coalesce($3, 0) = 0 OR n.Type = $3) AND NOT n.IsDeleted
   ORDER BY n.NoteDate DESC, n.NoteID DESC
 $$;
 
@@ -2216,10 +2224,15 @@ LANGUAGE sql AS $$
   UPDATE TemplateFieldCodes SET IsDeleted = true WHERE TemplateID = $1
 $$;
 
--- CaliberVersion.LoadChanges: "EXEC LoadVersionChanges <VersionID>".
-CREATE OR REPLACE FUNCTION LoadVersionChanges(p_VersionID integer) RETURNS SETOF VersionChanges
+-- CaliberVersion.LoadChanges: "EXEC LoadVersionChanges <VersionID>" -> the version's changes with their date
+-- (DateCreated) and category (VCategoryID, VCategory), grouped by category.
+DROP FUNCTION IF EXISTS LoadVersionChanges;
+CREATE OR REPLACE FUNCTION LoadVersionChanges(p_VersionID integer)
+RETURNS TABLE (ChangeID integer, VersionID integer, ChangeText text, DateCreated timestamp, VCategoryID integer, VCategory varchar)
 LANGUAGE sql STABLE AS $$
-  SELECT * FROM VersionChanges v WHERE v.VersionID = $1 AND NOT v.IsDeleted ORDER BY v.ChangeDate, v.ChangeID
+  SELECT v.ChangeID, v.VersionID, v.ChangeText, v.ChangeDate, v.VCategoryID, c.VCategory
+  FROM VersionChanges v LEFT JOIN VersionChangeCategories c ON c.VCategoryID = v.VCategoryID
+  WHERE v.VersionID = $1 AND NOT v.IsDeleted ORDER BY c.VCategory, v.ChangeDate, v.ChangeID
 $$;
 
 -- MobileSettings: "EXEC LoadMobileSettings <ClientID>" -> the client's latest mobile settings.
@@ -3235,17 +3248,20 @@ $$;
 
 -- ===== The mailing matrix defaults =====
 
--- MailingMatrixDefault: "GetDefaultMailMatrix" -> each kind of correspondence with its default and enabled
--- ways (bit masks) and whether mail is mandatory.
-CREATE OR REPLACE FUNCTION GetDefaultMailMatrix() RETURNS SETOF MailingMatrixDefaults
+-- MailingMatrixDefault: "GetDefaultMailMatrix" -> each kind of correspondence (MailingMatrixItems) with its default and
+-- enabled ways (bit masks) and whether mail is mandatory.
+DROP FUNCTION IF EXISTS GetDefaultMailMatrix;
+CREATE OR REPLACE FUNCTION GetDefaultMailMatrix() RETURNS TABLE (MailingMatrixID integer, Correspondence varchar, DefaultBitMask integer,
+  EnabledBitMask integer, MakeMailMandatory integer, TemplateID integer, UserType integer)
 LANGUAGE sql STABLE AS $$
-  SELECT * FROM MailingMatrixDefaults m ORDER BY m.MailingMatrixID
+  SELECT m.MailingMatrixID, m.Correspondence, m.DefaultBitMask, m.EnabledBitMask, m.MakeMailMandatory, m.TemplateID, m.UserType
+  FROM MailingMatrixItems m WHERE m.ClientID = 0 AND NOT m.IsDeleted ORDER BY m.UserType, m.DisplayOrder, m.MailingMatrixID
 $$;
 
 -- MailingMatrixDefault.Save: "UpdateDefaultMailMatrix" (@MailingMatrixID, @DefaultBitMask, @EnabledBitMask, @ForceMail, @UserID).
 CREATE OR REPLACE FUNCTION UpdateDefaultMailMatrix(p_MailingMatrixID integer, p_DefaultBitMask integer, p_EnabledBitMask integer, p_ForceMail boolean, p_UserID integer) RETURNS void
 LANGUAGE sql AS $$
-  UPDATE MailingMatrixDefaults SET DefaultBitMask = $2, EnabledBitMask = $3, MakeMailMandatory = CASE WHEN $4 THEN 1 ELSE 0 END WHERE MailingMatrixID = $1
+  UPDATE MailingMatrixItems SET DefaultBitMask = $2, EnabledBitMask = $3, MakeMailMandatory = CASE WHEN $4 THEN 1 ELSE 0 END WHERE MailingMatrixID = $1
 $$;
 
 -- MailMatrixDefaultByType: "GetContactMailMatrixDefaults" -> the defaults of each correspondence for each kind of contact.
@@ -3270,10 +3286,10 @@ END $$;
 CREATE OR REPLACE FUNCTION SetMailingMatrixForMiscTemplate(p_InMailingMatrix integer, p_TemplateID integer, p_Name varchar, p_UserType integer,
   p_MailingMatrixID integer, p_UserID integer) RETURNS void
 LANGUAGE sql AS $$
-  DELETE FROM MailingMatrixDefaults WHERE TemplateID = $2 AND $1 = 0;
-  UPDATE MailingMatrixDefaults SET Correspondence = $3 WHERE TemplateID = $2 AND $1 <> 0;
-  INSERT INTO MailingMatrixDefaults (Correspondence, TemplateID, UserType) SELECT $3, $2, $4
-  WHERE $1 <> 0 AND NOT EXISTS (SELECT 1 FROM MailingMatrixDefaults m WHERE m.TemplateID = $2);
+  UPDATE MailingMatrixItems SET IsDeleted = true WHERE TemplateID = $2 AND $1 = 0;
+  UPDATE MailingMatrixItems SET Correspondence = $3, IsDeleted = false WHERE TemplateID = $2 AND $1 <> 0;
+  INSERT INTO MailingMatrixItems (Correspondence, TemplateID, UserType) SELECT $3, $2, COALESCE($4, 0)
+  WHERE $1 <> 0 AND NOT EXISTS (SELECT 1 FROM MailingMatrixItems m WHERE m.TemplateID = $2);
 $$;
 
 -- ===== Violation stages =====

@@ -441,12 +441,22 @@ LANGUAGE sql STABLE AS $$
   SELECT r.RoleID, r.RoleName FROM Roles r WHERE NOT r.IsDeleted ORDER BY r.RoleName
 $$;
 
--- frmRoles: "EXEC LoadRoleProperties <CaliberExpress>" -> the role properties; those marked ExpressOnly only under Express.
+-- frmRoles: "EXEC LoadRoleProperties <CaliberExpress>" -> the role properties with the category its tree puts them under;
+-- those marked ExpressOnly only under Express.
+DROP FUNCTION IF EXISTS LoadRoleProperties;
 CREATE OR REPLACE FUNCTION LoadRoleProperties(CaliberExpress boolean)
-RETURNS TABLE (RolePropertyID integer, RolePropertyName varchar, Description text, AccountingFunction boolean)
+RETURNS TABLE (RolePropertyID integer, RolePropertyName varchar, Description text, AccountingFunction boolean, CategoryID integer)
 LANGUAGE sql STABLE AS $$
-  SELECT p.RolePropertyID, p.RolePropertyName, p.Description, p.AccountingFunction FROM RoleProperties p
+  SELECT p.RolePropertyID, p.RolePropertyName, p.Description, p.AccountingFunction, p.CategoryID FROM RoleProperties p
   WHERE $1 OR NOT p.ExpressOnly ORDER BY p.RolePropertyName
+$$;
+
+-- frmUsers: "SELECT dbo.IsUserNameUnique('<UserName>', <RefID>, <UserType>)" -> 1 when no login but this user's own
+-- (same RefID and UserType) takes that user name (in any case), else 0.
+CREATE OR REPLACE FUNCTION IsUserNameUnique(p_UserName varchar, p_RefID integer, p_UserType integer) RETURNS integer
+LANGUAGE sql STABLE AS $$
+  SELECT CASE WHEN EXISTS (SELECT 1 FROM Logins l WHERE lower(l.Username) = lower($1) AND NOT l.IsDeleted
+                                  AND NOT (l.RefID = $2 AND l.UserType = $3)) THEN 0 ELSE 1 END
 $$;
 
 -- frmRoles.Save: SaveRole @RoleID (0: new), @RoleName, @UserID; @NewRoleID out.
@@ -786,12 +796,25 @@ LANGUAGE sql STABLE AS $$ SELECT * FROM shell_LabelRows r WHERE r.GroupID = $1 A
 CREATE OR REPLACE FUNCTION LoadAddressesForLabels_ThirdPartyOmitEmail(GroupID integer) RETURNS SETOF shell_LabelRows
 LANGUAGE sql STABLE AS $$ SELECT * FROM shell_LabelRows r WHERE r.GroupID = $1 AND r.Is3rdParty AND NOT r.GetsEmail ORDER BY r.LotNumber, r.DisplayName $$;
 
--- "EXEC LoadAddressesForLabels_ClientContacts <ClientID>, <ContactGroupID or 0>, <IncludeExpired>" -> the client's contacts.
+-- Whether a client contact is listed for a contact group (0: any): a member of it (any group for 0, or none at all), and
+-- while a membership holds (no end date, or one not passed) unless expired ones are included.
+CREATE OR REPLACE FUNCTION shell_ClientContactListed(ClientContactID integer, ContactGroupID integer, IncludeExpired boolean) RETURNS boolean
+LANGUAGE sql STABLE AS $$
+  SELECT (COALESCE($2, 0) = 0 OR EXISTS (SELECT 1 FROM LinkContactToContactGroup l WHERE l.ContactID = $1 AND l.ContactGroupID = $2 AND NOT l.IsDeleted))
+    AND (COALESCE($3, false) OR NOT EXISTS (SELECT 1 FROM LinkContactToContactGroup l WHERE l.ContactID = $1 AND NOT l.IsDeleted AND (COALESCE($2, 0) = 0 OR l.ContactGroupID = $2))
+         OR EXISTS (SELECT 1 FROM LinkContactToContactGroup l WHERE l.ContactID = $1 AND NOT l.IsDeleted AND (COALESCE($2, 0) = 0 OR l.ContactGroupID = $2)
+                      AND (l.EndDate IS NULL OR l.EndDate >= CURRENT_DATE)))
+$$;
+
+-- "EXEC LoadAddressesForLabels_ClientContacts <ClientID>, <ContactGroupID or 0>, <IncludeExpired>" -> the client's contacts
+-- (those of the contact group when one is given; those whose membership ended only with IncludeExpired), with their title there.
 CREATE OR REPLACE FUNCTION LoadAddressesForLabels_ClientContacts(ClientID integer, ClientContactGroupID integer, IncludeExpired boolean)
 RETURNS TABLE (Name varchar, Title text, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar, UnitNumber varchar, Country varchar, ClientCode varchar)
 LANGUAGE sql STABLE AS $$
-  SELECT cc.Name, ''::text, cc.Address1, cc.Address2, cc.City, cc.State, cc.ZipCode, cc.UnitNumber, cc.Country, c.ClientCode
-  FROM ClientContacts cc JOIN Clients c ON c.ClientID = cc.ClientID WHERE cc.ClientID = $1 AND NOT COALESCE(cc.IsDeleted, false) ORDER BY cc.Name
+  SELECT cc.Name, COALESCE((SELECT l.Title FROM LinkContactToContactGroup l WHERE l.ContactID = cc.ClientContactID AND l.ContactGroupID = $2 AND NOT l.IsDeleted
+                             ORDER BY l.StartDate DESC LIMIT 1), '')::text, cc.Address1, cc.Address2, cc.City, cc.State, cc.ZipCode, cc.UnitNumber, cc.Country, c.ClientCode
+  FROM ClientContacts cc JOIN Clients c ON c.ClientID = cc.ClientID
+  WHERE cc.ClientID = $1 AND NOT COALESCE(cc.IsDeleted, false) AND shell_ClientContactListed(cc.ClientContactID, $2, $3) ORDER BY cc.Name
 $$;
 
 -- "EXEC [LoadAddressesForLabels_ClientContactsOmitEmail] ..." -> the same (a client contact's e-mail is not kept here).
@@ -813,7 +836,7 @@ CREATE VIEW shell_RecipientRows AS
     CASE WHEN c.SameAsUnit THEN u.Address1 ELSE c.Address1 END AS MailingAddress1, CASE WHEN c.SameAsUnit THEN u.Address2 ELSE c.Address2 END AS MailingAddress2,
     CASE WHEN c.SameAsUnit THEN u.City ELSE c.City END AS MailingCity, CASE WHEN c.SameAsUnit THEN u.State ELSE c.State END AS MailingState,
     concat_ws(';', NULLIF(c.Email1, ''), NULLIF(c.Email2, '')) AS Emails,
-    l.IsOwner, l.IsOccupant, l.IsRenter, l.Is3rdParty, a.IsCurrent, u.DistrictNumber, u.GroupID, u.ClientID, cl.DivisionID
+    l.IsOwner, l.IsOccupant, l.IsRenter, l.Is3rdParty, a.IsCurrent, u.DistrictNumber, u.GroupID, u.ClientID, cl.DivisionID, a.UnitAccountID
   FROM Units u JOIN UnitAccounts a ON a.UnitID = u.UnitID AND NOT a.IsDeleted
     JOIN LinkContactToUnitAccount l ON l.UnitAccountID = a.UnitAccountID AND NOT l.IsDeleted JOIN Contacts c ON c.ContactID = l.ContactID AND NOT c.IsDeleted
     JOIN Clients cl ON cl.ClientID = u.ClientID LEFT JOIN Employees e ON e.EmployeeID = cl.ManagerID
@@ -822,7 +845,14 @@ CREATE VIEW shell_RecipientRows AS
 -- "EXEC LoadEmailAlertRecipients group, client, division, owners, allOwners, occupants, clientContacts, allClientContacts,
 -- contactGroupID, contactGroupName, vendors, expiredInsurance, expiringInsurance, expiringDays, achFilter, district, userID,
 -- thirdParty" -> the homeowner contacts of the narrowest part given (group, else client, else division, else all): owners
--- (of current accounts, or of all with allOwners), occupants and third parties as asked, in the district when one is given.
+-- (of current accounts, or of all with allOwners), occupants and third parties as asked, in the district when one is given,
+-- of accounts on ACH (achFilter 1) or not (2); the client contacts of its associations (RefType 25: all, or those of the contact
+-- group); its associations' vendors (RefType 14: those whose insurance has expired, or expires within expiringDays, when asked).
+CREATE OR REPLACE FUNCTION shell_RecipientScope(ClientID integer, DivisionID integer, p_GroupID integer, p_ClientID integer, p_DivisionID integer) RETURNS boolean
+LANGUAGE sql STABLE AS $$
+  SELECT CASE WHEN COALESCE($3, 0) > 0 THEN $1 = (SELECT g.ClientID FROM Groups g WHERE g.GroupID = $3) WHEN COALESCE($4, 0) > 0 THEN $1 = $4
+              WHEN COALESCE($5, 0) > 0 THEN $2 = $5 ELSE true END
+$$;
 CREATE OR REPLACE FUNCTION LoadEmailAlertRecipients(GroupID integer, ClientID integer, DivisionID integer, Owners boolean, AllOwners boolean,
   Occupants boolean, ClientContacts boolean, AllClientContacts boolean, ClientContactGroupID integer, ClientContactGroupName varchar, Vendors boolean,
   ExpiredInsurance boolean, ExpiringInsurance boolean, ExpiringDays integer, ACHFilter integer, DistrictNumber varchar, UserID integer, ThirdParty boolean)
@@ -832,7 +862,27 @@ LANGUAGE sql STABLE AS $$
   WHERE (CASE WHEN COALESCE($1, 0) > 0 THEN r.GroupID = $1 WHEN COALESCE($2, 0) > 0 THEN r.ClientID = $2 WHEN COALESCE($3, 0) > 0 THEN r.DivisionID = $3 ELSE true END)
     AND (($4 AND r.IsOwner AND (r.IsCurrent OR $5)) OR ($6 AND r.IsOccupant AND r.IsCurrent) OR (COALESCE($18, false) AND r.Is3rdParty AND r.IsCurrent))
     AND (COALESCE($16, '') = '' OR r.DistrictNumber = $16)
-  ORDER BY r.ClientName, r.LotNumber, r.DisplayName
+    AND (COALESCE($15, 0) = 0 OR EXISTS (SELECT 1 FROM ACHDefinitions d WHERE d.UnitAccountID = r.UnitAccountID AND d.IsActive AND NOT d.IsDeleted) = ($15 = 1))
+  UNION ALL
+  SELECT 25, cc.ClientContactID, cc.Name::text, NULL, NULL, NULL, cl.ClientName, trim(COALESCE(e.FirstName, '') || ' ' || COALESCE(e.LastName, '')), NULL, cc.UnitNumber,
+    cc.Address1, cc.Address2, cc.City, cc.State, cc.ZipCode, cc.Country, NULL, NULL, NULL, NULL, NULL, NULL, NULL, cc.Address1, cc.Address2, cc.City, cc.State,
+    (SELECT string_agg(m.Email, ';' ORDER BY m.IsPrimary DESC, m.EmailID) FROM Emails m WHERE m.RefType = 25 AND m.RefID = cc.ClientContactID AND NOT m.IsDeleted),
+    false, false, false, false, true, NULL, 0, cl.ClientID, cl.DivisionID, 0
+  FROM ClientContacts cc JOIN Clients cl ON cl.ClientID = cc.ClientID LEFT JOIN Employees e ON e.EmployeeID = cl.ManagerID
+  WHERE COALESCE($7, false) AND NOT COALESCE(cc.IsDeleted, false) AND shell_RecipientScope(cl.ClientID, cl.DivisionID, $1, $2, $3)
+    AND shell_ClientContactListed(cc.ClientContactID, CASE WHEN COALESCE($8, false) THEN 0 ELSE $9 END, false)
+  UNION ALL
+  SELECT 14, v.VendorID, v.CompanyName::text, NULL, NULL, NULL, NULL, NULL, NULL, NULL, v.Address1, v.Address2, v.City, v.State, v.Zip, v.Country,
+    NULL, NULL, NULL, NULL, NULL, NULL, NULL, v.Address1, v.Address2, v.City, v.State, v.Email, false, false, false, false, true, NULL, 0, 0, 0, 0
+  FROM Vendors v
+  WHERE COALESCE($11, false) AND NOT v.IsDeleted
+    AND (COALESCE($1, 0) = 0 AND COALESCE($2, 0) = 0 AND COALESCE($3, 0) = 0
+         OR EXISTS (SELECT 1 FROM VendorAssignments a JOIN Clients cl ON cl.ClientID = a.RefID WHERE a.VendorID = v.VendorID AND a.RefType = 1
+                      AND NOT COALESCE(a.DoNotAllow, false) AND shell_RecipientScope(cl.ClientID, cl.DivisionID, $1, $2, $3)))
+    AND (NOT (COALESCE($12, false) OR COALESCE($13, false))
+         OR EXISTS (SELECT 1 FROM VendorInsurance i WHERE i.VendorID = v.VendorID AND NOT i.IsDeleted
+                      AND ($12 AND i.ExpirationDate < CURRENT_DATE OR $13 AND i.ExpirationDate >= CURRENT_DATE AND i.ExpirationDate <= CURRENT_DATE + COALESCE($14, 0))))
+  ORDER BY 1, 7, 9, 3
 $$;
 
 -- "EXEC LoadEmailAlertRecipients2 ..." (the same arguments) -> the same recipients.
@@ -869,6 +919,13 @@ $$;
 CREATE OR REPLACE FUNCTION LoadLanguages() RETURNS TABLE (LanguageId integer, Name varchar, ShowOrder integer, Available boolean)
 LANGUAGE sql STABLE AS $$
   SELECT l.LanguageId, l.Name, l.ShowOrder, l.Available FROM Languages l ORDER BY l.ShowOrder, l.Name
+$$;
+
+-- frmManagementCompanySettings.SaveLanguages: "UpdateLaguanges" (@AvailableLanguagesIDs, @UnavailableLanguagesIDs: tables
+-- of language IDs) marks the checked languages available and the others not.
+CREATE OR REPLACE FUNCTION UpdateLaguanges(p_AvailableLanguagesIDs integer[], p_UnavailableLanguagesIDs integer[]) RETURNS void
+LANGUAGE sql AS $$
+  UPDATE Languages l SET Available = l.LanguageId = ANY ($1) WHERE l.LanguageId = ANY ($1) OR l.LanguageId = ANY ($2)
 $$;
 
 -- Data.GroupCostCenters: "EXEC [LoadGroupCostCenters]" -> GroupID, CostCenterID of each group.
