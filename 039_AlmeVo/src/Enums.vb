@@ -4534,34 +4534,35 @@ Public Class Enums
         PhoneNumber
         VendorTaxIDNumber
         Block
-    ' Names the 005 (Caliber) files use.
-    AdditionalAcctNumber = 32
-    CFData = 33
+    ' Names the search results form (005 frmSearchResults) uses: those of a search the toolbox offers are that search's
+    ' position in its list (a custom field search is -1).
+    AdditionalAcctNumber = AccountNumber2
+    CFData = -1
     CaptiveInsurer = 34
-    CheckNumber_AP = 35
-    CheckNumber_AR = 36
-    ClientContacts = 37
+    CheckNumber_AP = CheckNumberAP
+    CheckNumber_AR = CheckNumberAR
+    ClientContacts = PhoneNumber
     ClientContactsEmail = 38
-    ClientEmail = 39
+    ClientEmail = EmailAddress
     Client_Master = 40
-    Clients = 41
-    Clients_And_SubClients = 42
-    CodeNumber = 43
+    Clients = Client
+    Clients_And_SubClients = ClientCode
+    CodeNumber = SecurityCode
     CorporateCaptive = 44
-    Divisions = 45
+    Divisions = Division
     Divisions_Master = 46
-    Groups_And_CorpCaptives = 47
-    Invoices = 48
-    MailingAddress = 49
-    Maintenance = 50
+    Groups_And_CorpCaptives = GroupCode
+    Invoices = InvoiceNumber
+    MailingAddress = OwnerMailingAddress1
+    Maintenance = WorkOrderNumber
     PendingActivations = 51
-    PlateNumber = 52
-    SerialNumber = 53
+    PlateNumber = VehicleLicense
+    SerialNumber = PassBadgeKey
     SubClients = 54
-    TaxID_Vendors = 55
-    UnitAddress = 56
-    Vendors_Manage = 57
-    Violations = 58
+    TaxID_Vendors = VendorTaxIDNumber
+    UnitAddress = StreetAddress
+    Vendors_Manage = VendorName
+    Violations = ViolationNumber
     End Enum
 
     ''' <summary>
