@@ -66,6 +66,10 @@ Public Class Issue33StandInJobTests
         End Sub
     End Class
 
+    Private Shared Function Descendants(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(k) {k}.Concat(Descendants(k)))
+    End Function
+
     Private Shared Function FindNode(nodes As TreeNodeCollection, text As String) As TreeNode
         For Each n As TreeNode In nodes
             If n.Text = text Then Return n
@@ -173,6 +177,30 @@ Public Class Issue33StandInJobTests
                         GetType(Caliber.frmBatchViewer).GetMethod("gvMain_RowStyle", Any).Invoke(bv, {view, New DevExpress.XtraGrid.Views.Grid.RowStyleEventArgs(view.FocusedRowHandle, look, DevExpress.XtraGrid.Views.Grid.GridRowCellState.Focused)})
                         Assert.Equal(Drawing.SystemColors.Highlight, look.BackColor)
                         Assert.Equal(Drawing.SystemColors.HighlightText, look.ForeColor)
+                    End Using
+                End Sub)
+    End Sub
+
+    ' Check layout (frmCheckLayout): with no setting saved the form asks for a new one's name; the
+    ' named setting is added to the list and chosen.
+    <Fact>
+    Public Sub CheckLayout_ANewSettingNamed_IsListedAndChosen()
+        Dim er As String = ""
+        Assert.True(mDB.Data.ExecuteSQL("DELETE FROM CheckSettings", er), er)
+        Sta.Run(Sub()
+                    Dim answer As New Timer With {.Interval = 200}
+                    AddHandler answer.Tick, Sub()
+                                                For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Modal AndAlso d.Text = "Check Setting Name").ToList()
+                                                    Descendants(box).OfType(Of TextBox)().First().Text = "Wide Check"
+                                                    Descendants(box).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "OK").PerformClick()
+                                                Next
+                                            End Sub
+                    answer.Start()
+                    Using f As New Caliber.frmCheckLayout
+                        f.Show()
+                        answer.Stop()
+                        Dim settings = CType(Member(f, "cboCheckSettings"), DevExpress.XtraEditors.ComboBoxEdit)
+                        Assert.Equal("Wide Check", CType(settings.SelectedItem, Common_Objects.CheckSetting).Name)
                     End Using
                 End Sub)
     End Sub
