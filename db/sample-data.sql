@@ -690,3 +690,34 @@ SELECT i.MailingMatrixID, 2, 2, false, true FROM MailingMatrixItems i
 WHERE i.Correspondence = 'Remittance Advice' AND NOT EXISTS (SELECT 1 FROM MailingMatrixSettings s WHERE s.MailingMatrixID = i.MailingMatrixID AND s.UserType = 2 AND s.RefID = 2);
 -- Positive pay: First Community Bank takes the program's own file layout (PPOutputType 4, CaliberDefault).
 UPDATE Banks SET PPOutputType = 4 WHERE Name = 'First Community Bank';
+-- Central disbursing: the management company's own accounts (ClientID -1, as its payments): its disbursing cash at First Community
+-- Bank and what it owes the associations; and two invoices the associations paid through it (PaymentType -3), waiting to be
+-- disbursed: GL-1003 of Willow Creek HOA and BSE-2003 of Harbor View Rentals; loading again leaves one of each.
+INSERT INTO Accounts (ClientID, AccountNumber, AccountName, AccountTypeID, DisplayOrder, IsBankLink, BankID, BankAccountNumber, Reserve, CheckNumberSeries, StartingCheckNumber)
+SELECT x.* FROM (VALUES (-1, '1000', 'Disbursing Cash', 1, 1, true, 1, '4400119999', false, 0, 5001),
+                        (-1, '2100', 'Due to Associations', 2, 2, false, 0, NULL, false, 0, 1)) x
+WHERE NOT EXISTS (SELECT 1 FROM Accounts a WHERE a.ClientID = -1 AND a.AccountNumber = x.column2);
+INSERT INTO Invoices (ClientID, PayeeType, PayeeID, InvoiceNumber, InvoiceDate, DueDate, PostingDate, Amount, APGLAccountID, PaymentTypeID,
+                      PaymentGLAccountID, PaymentCCID, Received, ReceivedDate, APApproved, APApprovedDate, ReadyToPay, ReadyToPayDate, CreatedBy)
+SELECT x.* FROM (VALUES (1, 14, 1, 'GL-1003', '2026-01-25'::timestamp, '2026-02-24'::timestamp, '2026-01-25'::timestamp, 210, 4, -3, 1, 1, true,
+                         '2026-01-26'::timestamp, true, '2026-01-27'::timestamp, true, '2026-01-27'::timestamp, 1),
+                        (2, 14, 2, 'BSE-2003', '2026-01-26'::timestamp, '2026-02-25'::timestamp, '2026-01-26'::timestamp, 95, 13, -3, 10, 3, true,
+                         '2026-01-27'::timestamp, true, '2026-01-28'::timestamp, true, '2026-01-28'::timestamp, 1)) x
+WHERE NOT EXISTS (SELECT 1 FROM Invoices i WHERE i.InvoiceNumber = x.column4);
+INSERT INTO InvoiceLineItems (InvoiceID, PostingDate, Description, Quantity, UnitPrice, Amount, ExpenseGLAccountID, CostCenterID)
+SELECT i.InvoiceID, i.InvoiceDate, l.d, 1, i.Amount, i.Amount, l.a, i.PaymentCCID
+FROM Invoices i JOIN (VALUES ('GL-1003', 'Tree trimming', 8), ('BSE-2003', 'Replace exit sign', 17)) l (n, d, a) ON l.n = i.InvoiceNumber
+WHERE NOT EXISTS (SELECT 1 FROM InvoiceLineItems li WHERE li.InvoiceID = i.InvoiceID);
+INSERT INTO Payments (ClientID, PaymentGLAccountID, PaymentCCID, PayeeName, PayeeType, PayeeID, PaymentType, CheckNumber, CheckNumberSeries, Amount,
+                      PaymentDate, Memo, PayeeAddress, Printed, Voided, CreatedBy)
+SELECT i.ClientID, i.PaymentGLAccountID, i.PaymentCCID, v.CompanyName, 14, v.VendorID, -3, '', 0, i.Amount, '2026-02-02', i.InvoiceNumber,
+       v.Address1 || ', ' || v.City || ', ' || v.State || ' ' || v.Zip, false, false, 1
+FROM Invoices i JOIN Vendors v ON v.VendorID = i.PayeeID
+WHERE i.InvoiceNumber IN ('GL-1003', 'BSE-2003') AND NOT EXISTS (SELECT 1 FROM Payments p WHERE p.PaymentType = -3 AND p.Memo = i.InvoiceNumber);
+INSERT INTO LinkInvoiceToPayment (InvoiceID, PaymentID)
+SELECT i.InvoiceID, p.PaymentID FROM Invoices i JOIN Payments p ON p.PaymentType = -3 AND p.Memo = i.InvoiceNumber
+WHERE NOT EXISTS (SELECT 1 FROM LinkInvoiceToPayment k WHERE k.InvoiceID = i.InvoiceID);
+INSERT INTO AppliedPaymentsAP (PaymentID, InvoiceID, LineItemID, PaymentGLAccount, CostCenterID, Amount, CreatedBy)
+SELECT p.PaymentID, i.InvoiceID, li.LineItemID, p.PaymentGLAccountID, p.PaymentCCID, li.Amount, 1
+FROM Invoices i JOIN Payments p ON p.PaymentType = -3 AND p.Memo = i.InvoiceNumber JOIN InvoiceLineItems li ON li.InvoiceID = i.InvoiceID
+WHERE NOT EXISTS (SELECT 1 FROM AppliedPaymentsAP ap WHERE ap.InvoiceID = i.InvoiceID);

@@ -1415,30 +1415,36 @@ BEGIN
     FirstSignerID = coalesce($13, 0), SecondSignerID = coalesce($14, 0), ModifiedBy = $15;
 END $$;
 
--- frmCentralDisbursing: "EXEC [LoadCDChartOfAccounts]" -> the management company's own accounts (ClientID 0) with
--- their type, sign and balance (sysID: the account's ID).
-CREATE OR REPLACE FUNCTION LoadCDChartOfAccounts() RETURNS TABLE (AccountID integer, sysID integer, ClientID integer, AccountNumber varchar,
-  AccountName varchar, AccountTypeID integer, AccountType varchar, DebitPositive boolean, IsBankLink boolean, BankID integer, BankAccountNumber varchar,
-  Balance numeric)
-LANGUAGE sql STABLE AS $$
-  SELECT a.AccountID, a.AccountID, a.ClientID, a.AccountNumber, a.AccountName, a.AccountTypeID, t.AccountType, coalesce(t.DebitPositive, true),
-    a.IsBankLink, a.BankID, a.BankAccountNumber,
-    coalesce((SELECT sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END) FROM GeneralLedger g WHERE g.AccountID = a.AccountID AND NOT g.IsDeleted), 0)
-  FROM Accounts a LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID WHERE a.ClientID = 0 AND NOT a.IsDeleted ORDER BY a.AccountNumber
-$$;
+-- frmCentralDisbursing: "EXEC [LoadCDChartOfAccounts]" -> the management company's own accounts (ClientID -1, as its payments) with
+-- their type, category, sign and balance, as Account(dr) reads them (sysID: the account's ID).
+DROP FUNCTION IF EXISTS LoadCDChartOfAccounts();
+DROP VIEW IF EXISTS APCDAccountRow;
+CREATE VIEW APCDAccountRow AS
+  SELECT a.*, a.AccountID AS sysID, coalesce(t.DebitPositive, true) AS DebitPositive,
+    coalesce((SELECT sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END) FROM GeneralLedger g WHERE g.AccountID = a.AccountID AND NOT g.IsDeleted), 0) AS Balance
+  FROM APGLAccountRow a LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID;
+CREATE OR REPLACE FUNCTION LoadCDChartOfAccounts() RETURNS SETOF APCDAccountRow
+LANGUAGE sql STABLE AS $$ SELECT a.* FROM APCDAccountRow a WHERE a.ClientID = -1 AND NOT a.IsDeleted ORDER BY a.AccountNumber $$;
 
--- frmCentralDisbursing: the payments waiting for disbursing (not printed, not voided).
+-- frmCentralDisbursing: the associations' payments made by central disbursing (PaymentType -3) waiting for it: not printed, not
+-- voided, their invoices not yet linked to a disbursing payment (SaveCDPaymentLink keeps the invoice as OriginalPaymentID).
+CREATE OR REPLACE FUNCTION cd_pendingpayments() RETURNS SETOF APPaymentRow
+LANGUAGE sql STABLE AS $$
+  SELECT * FROM ap_paymentrows(NULL, NULL) p WHERE p.PaymentType = -3 AND p.ClientID > 0 AND NOT p.Printed AND NOT p.Voided
+    AND NOT EXISTS (SELECT 1 FROM CDPaymentLinks l JOIN LinkInvoiceToPayment k ON k.InvoiceID = l.OriginalPaymentID AND NOT k.IsDeleted
+                    WHERE k.PaymentID = p.PaymentID AND NOT l.IsDeleted)
+$$;
 CREATE OR REPLACE FUNCTION LoadPendingCDTransactions() RETURNS SETOF APPaymentRow
-LANGUAGE sql STABLE AS $$ SELECT * FROM ap_paymentrows(NULL, NULL) p WHERE NOT p.Printed AND NOT p.Voided ORDER BY p.PaymentDate, p.PaymentID $$;
+LANGUAGE sql STABLE AS $$ SELECT * FROM cd_pendingpayments() p ORDER BY p.PaymentDate, p.PaymentID $$;
 CREATE OR REPLACE FUNCTION LoadPendingCDPayments() RETURNS SETOF APPaymentRow
-LANGUAGE sql STABLE AS $$ SELECT * FROM ap_paymentrows(NULL, NULL) p WHERE NOT p.Printed AND NOT p.Voided ORDER BY p.PayeeName, p.PaymentID $$;
+LANGUAGE sql STABLE AS $$ SELECT * FROM cd_pendingpayments() p ORDER BY p.PayeeName, p.PaymentID $$;
 
 -- frmCentralDisbursing: what each waiting payment pays (its applied lines).
 CREATE OR REPLACE FUNCTION LoadPendingCDTransactionDetails() RETURNS TABLE (ID integer, PaymentID integer, InvoiceID integer, InvoiceNumber varchar,
   LineItemID integer, AccountID integer, AccountName text, CostCenterID integer, CostCenterName varchar, Description varchar, Amount numeric, Applied numeric,
   Balance numeric, VendorCode varchar)
 LANGUAGE sql STABLE AS $$
-  SELECT d.* FROM Payments p, LATERAL LoadPaymentDetails(p.PaymentID) d WHERE NOT p.Printed AND NOT p.Voided AND NOT p.IsDeleted
+  SELECT d.* FROM cd_pendingpayments() p, LATERAL LoadPaymentDetails(p.PaymentID) d
 $$;
 CREATE OR REPLACE FUNCTION LoadPendingCDPaymentDetails() RETURNS TABLE (ID integer, PaymentID integer, InvoiceID integer, InvoiceNumber varchar,
   LineItemID integer, AccountID integer, AccountName text, CostCenterID integer, CostCenterName varchar, Description varchar, Amount numeric, Applied numeric,

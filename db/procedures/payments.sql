@@ -785,7 +785,7 @@ LANGUAGE sql AS $$
          a.BankAccountNumber, b.BranchIdentifier
   FROM Payments p JOIN Accounts a ON a.AccountID = p.PaymentGLAccountID LEFT JOIN Banks b ON b.BankID = a.BankID
   WHERE a.BankID = p_bankid AND p.PaymentDate >= p_startdate AND NOT COALESCE(p.IsDeleted, false)
-    AND p.PositivePayBatchID = 0
+    AND p.PositivePayBatchID = 0 AND coalesce(p.CheckNumber, '') <> ''
   ORDER BY p.PaymentDate, p.CheckNumber;
 $$;
 
