@@ -113,4 +113,38 @@ Public Class Issue32PayablesTests
                     End Using
                 End Sub)
     End Sub
+    ' Default AP payment accounts (AP > Configure Default AP Payment Accounts): each association offers its bank
+    ' accounts by their shown names; the one chosen and saved is the one shown when the window opens again.
+    <Fact>
+    Public Sub DefaultAPPaymentAccounts_OfferTheBankAccounts_AndKeepTheSavedChoice()
+        Dim combo = Function(f As Caliber.frmAPPaymentAccounts) f.Controls.Find("Panel1", True)(0).Controls.OfType(Of ControlsLib.BMComboBox)().First(Function(c) CInt(c.Tag) = 1)
+        Sta.Run(Sub()
+                    Using answerer As New Timer With {.Interval = 300, .Enabled = True}, f As New Caliber.frmAPPaymentAccounts()
+                        AddHandler answerer.Tick, Sub() Answer()
+                        f.Show()
+                        Dim c = combo(f)
+                        Assert.Equal({"None", "1000 - Operating Cash", "1010 - Reserve Cash"}, c.Items.Cast(Of SharedObjects.ComboObj)().Select(Function(o) o.ToString()).ToArray())
+                        c.SelectedIndex = 2
+                        GetType(Caliber.frmAPPaymentAccounts).GetMethod("btnSave_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
+                    End Using
+                    Using f As New Caliber.frmAPPaymentAccounts()
+                        f.Show()
+                        Assert.Equal(2, CType(combo(f).SelectedItem, SharedObjects.ComboObj).ID)
+                    End Using
+                End Sub)
+    End Sub
+
+    ' 1099 print settings (AP > 1099 Output > Configure 1099 Print Settings): each form type shows its layout image.
+    <Fact>
+    Public Sub Configure1099Layouts_ShowsTheLayoutImageOfEachFormType()
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmConfigure1099Layouts()
+                        f.Show()
+                        For i = 0 To 1
+                            f.rdoDocType.SelectedIndex = i
+                            Assert.NotNull(f.pbCheck.BackgroundImage)
+                        Next
+                    End Using
+                End Sub)
+    End Sub
 End Class
