@@ -721,3 +721,7 @@ INSERT INTO AppliedPaymentsAP (PaymentID, InvoiceID, LineItemID, PaymentGLAccoun
 SELECT p.PaymentID, i.InvoiceID, li.LineItemID, p.PaymentGLAccountID, p.PaymentCCID, li.Amount, 1
 FROM Invoices i JOIN Payments p ON p.PaymentType = -3 AND p.Memo = i.InvoiceNumber JOIN InvoiceLineItems li ON li.InvoiceID = i.InvoiceID
 WHERE NOT EXISTS (SELECT 1 FROM AppliedPaymentsAP ap WHERE ap.InvoiceID = i.InvoiceID);
+-- Check signers of Willow Creek HOA (GetSigners): Maria Lopez (an employee, SignerType 0) and its board's Linda Park (a client
+-- contact, SignerType 1).
+UPDATE Clients c SET FirstSignerID = 1, FirstSignerType = 0, SecondSignerID = cc.ClientContactID, SecondSignerType = 1
+FROM ClientContacts cc WHERE c.ClientID = 1 AND cc.ClientID = 1 AND cc.Name = 'Linda Park';
