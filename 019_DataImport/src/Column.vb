@@ -628,7 +628,7 @@ Public Class Column
                                 getClient = True
                             End If
                         End If
-                        Dim search As String = mComboTableDataField & "=" & sNull(retValue)
+                        Dim search As String = mComboTableDataField & "=" & sNull(retValue, 1)
                         If getClient Then
                             search = search & " AND ClientID = " & iNull(dr("ClientID"))
                         End If

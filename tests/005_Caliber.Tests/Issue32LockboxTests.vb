@@ -1,0 +1,34 @@
+Imports Xunit
+
+' Lockbox import (issue 32, point 18): a file of two payments, loaded through the program's own
+' import class as the Import Lockbox File menu item runs it (frmMain LockBoxMenuItemClick), finds
+' the homes the payments are for.
+Public Class Issue32LockboxTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Caliber.Globals.DT = mDB.Data
+        Common_Objects.Globals.DT = mDB.Data
+        DataImport.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+        Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+    End Sub
+
+    <Fact>
+    Public Sub LockboxFile_OfTwoPayments_FindsTheirHomes()
+        Dim er As String = "", banks As New DataTable
+        Assert.True(mDB.Data.SelectFillTable("EXEC LoadLockboxImports 1", banks, er, ""), er)
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "lockbox-h11-test.txt")
+        IO.File.WriteAllText(file, "Data" & vbLf & "WCH-0002,50.00,1201,01/20/2026" & vbLf & "WCH-0003,175.00,1202,01/20/2026" & vbLf)
+        Dim import As New DataImport.Import(Caliber.Globals.gCore)
+        Assert.True(import.LoadImportProcessForLockboxTransactions(banks.Rows(0), er), er)
+        import.ImportFileLocation = file
+        Assert.True(import.LoadSourceDataForLockbox(er, True), er)
+        Dim rows = import.FilledImportDataTable.Select("", "RefNumber")
+        Assert.Equal({"2", "3"}, rows.Select(Function(r) CStr(r("AccountNumber"))).ToArray())
+        Assert.Equal({1, 1}, rows.Select(Function(r) CInt(r("ClientID"))).ToArray())
+    End Sub
+End Class
