@@ -1831,9 +1831,11 @@ CREATE OR REPLACE FUNCTION LoadCheckSetting(ClientID integer) RETURNS SETOF Chec
 LANGUAGE sql STABLE AS $$
   SELECT s.* FROM CheckSettings s WHERE NOT s.IsDeleted AND (s.ClientID = $1 OR s.IsDefault) ORDER BY s.ClientID = $1 DESC, s.CheckSettingID LIMIT 1
 $$;
--- 060, 041, 092: "[LoadCheckSettings]" -> every layout (DisplayName: its name).
-CREATE OR REPLACE FUNCTION LoadCheckSettings() RETURNS TABLE (CheckSettingID integer, ClientID integer, Name text, DisplayName text, IsDefault boolean, AccountID integer)
-LANGUAGE sql STABLE AS $$ SELECT s.CheckSettingID, s.ClientID, s.Name, s.Name, s.IsDefault, 0 FROM CheckSettings s WHERE NOT s.IsDeleted ORDER BY s.Name $$;
+-- 060, 041, 092, frmCheckLayout: "[LoadCheckSettings]" -> every layout whole, as CheckSetting(dr) reads it (DisplayName: its name).
+DROP FUNCTION IF EXISTS LoadCheckSettings();
+CREATE OR REPLACE VIEW APCheckSettingRow AS SELECT s.*, s.Name AS DisplayName, 0 AS AccountID FROM CheckSettings s;
+CREATE OR REPLACE FUNCTION LoadCheckSettings() RETURNS SETOF APCheckSettingRow
+LANGUAGE sql STABLE AS $$ SELECT s.* FROM APCheckSettingRow s WHERE NOT s.IsDeleted ORDER BY s.Name $$;
 
 -- Many forms: "EXEC LoadAssignedClients <UserID>" -> the associations the user works with.
 CREATE OR REPLACE FUNCTION LoadAssignedClients(UserID integer) RETURNS TABLE (ClientID integer, ClientName varchar, ClientCode varchar, Inactive boolean,
