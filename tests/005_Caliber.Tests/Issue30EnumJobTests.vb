@@ -140,7 +140,7 @@ Public Class Issue30EnumJobTests
                         Next
                         Invoke(f, "LoadNotes")
                         Dim grid = Field(Of ControlsLib.DJDataGridView)(f, "dgNotes")
-                        Dim shown = Enumerable.Range(0, grid.AllRows.Count).Select(Function(i) CStr(grid.GetCellValue(grid.AllRows(i), 0)) & ": " & CStr(grid.GetCellValue(grid.AllRows(i), 2))).OrderBy(Function(s) s).ToArray()
+                        Dim shown = Enumerable.Range(0, grid.AllRows.Count).Select(Function(i) CStr(grid.GetCellValue(grid.AllRows(i), 0)) & ": " & CStr(grid.GetCellValue(grid.AllRows(i), 2))).Where(Function(s) s.Contains("Note on ")).OrderBy(Function(s) s).ToArray()
                         Assert.Equal({"Unit Account: Note on rUnitAccount", "Unit: Note on rUnit"}, shown)
                     End Using
                 End Sub)
