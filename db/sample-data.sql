@@ -883,3 +883,23 @@ INSERT INTO Deposits (ClientID, BankAccountID, AccountID, UserID, IsOpen, OpenDa
 INSERT INTO DepositItems (DepositID, Amount, Payer, CheckNumber, CreatedBy)
 SELECT d.DepositID, a, n, c, 1 FROM Deposits d, (VALUES (250, 'Ana Silva', '1041'), (180, 'Tom Reed', '2208')) x(a, n, c)
 WHERE d.ClientID = 1 AND d.IsOpen;
+
+-- Lockbox import (issue 32, point 18): each payment of a lockbox file carries the lockbox code its coupon's scan line
+-- prints before the account number; the import finds the payment posting code by it (PostingCodes.LockBoxCode, the
+-- association's PMT '0412'), and so its association. First Community Bank's lines become: lockbox code, account
+-- number, amount, check number, date. The lockbox report and the did-not-process list read the shown account number
+-- and code under 'Unit Account Number' and 'Posting Code ID'.
+INSERT INTO ImportParameters (ImportTypeID, ImportTable, ImportColumnName, ImportColDisplayName, DataType, DisplayOrder, IsRequired, IsCombo,
+                              ComboTable, ComboTableIDField, ComboTableDataField)
+SELECT t.ImportTypeID, 'ARTransactions', 'PostingCode', 'Posting Code ID', 1, 0, true, true, 'PostingCodes', 'PostingCodeID', 'LockBoxCode'
+FROM ImportTypes t WHERE t.ImportTypeEnum = 1;
+UPDATE ImportParameters p SET ImportColDisplayName = 'Unit Account Number' FROM ImportTypes t
+WHERE t.ImportTypeID = p.ImportTypeID AND t.ImportTypeEnum = 1 AND p.ImportColumnName = 'AccountNumber';
+UPDATE ImportDefinitions SET DefinitionBlob = convert_to(replace(replace(replace(replace(replace(replace(convert_from(DefinitionBlob, 'UTF8'),
+  '<SectionCount>4</SectionCount>', '<SectionCount>5</SectionCount>'),
+  '<UseSectionNumber>4<', '<UseSectionNumber>5<'), '<UseSectionNumber>3<', '<UseSectionNumber>4<'),
+  '<UseSectionNumber>2<', '<UseSectionNumber>3<'), '<UseSectionNumber>1<', '<UseSectionNumber>2<'),
+  '<DestColumns>', '<DestColumns><Column><ColumnName>PostingCode</ColumnName><SourceCols><SourceColName>Data</SourceColName></SourceCols>' ||
+  '<Transforms><Transform><TransformType>1</TransformType><Delimiter>,</Delimiter><SectionCount>5</SectionCount><UseSectionNumber>1</UseSectionNumber>' ||
+  '<SourceColName>Data</SourceColName><DestColName>PostingCode</DestColName></Transform></Transforms></Column>'), 'UTF8')
+WHERE DefinitionName = 'First Community Bank Lockbox';
