@@ -87,12 +87,8 @@ Public Class frmSimplePath
             fdlg.Multiselect = False
             If fdlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 txtExcelPath.Text = fdlg.FileName
-                ' btnBrowse has DialogResult = Cancel in the designer, so without resetting to
-                ' None here the browse click would also close this form as cancelled.
                 DialogResult = Windows.Forms.DialogResult.None 'Force User to select a button to return
             Else
-                ' Reset even when the file dialog is cancelled, or the Cancel result from
-                ' btnBrowse would close this form.
                 DialogResult = Windows.Forms.DialogResult.None 'Force User to select a button to return
             End If
         Catch ex As Exception
