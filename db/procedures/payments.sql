@@ -1156,16 +1156,16 @@ RETURNS TABLE (PostID integer, DateCreated timestamp, UsersName varchar) LANGUAG
   FROM DelinquencyPosts p LEFT JOIN Employees e ON e.EmployeeID = p.CreatedBy ORDER BY p.DateCreated DESC;
 $$;
 
--- Delinquency process runs: the open delinquencies of a client with account details.
+-- Delinquency process runs: the open delinquencies of a client with account details and the display order of the stage each is at (CurrDisplayOrder).
 CREATE OR REPLACE FUNCTION LoadDelinquencyOpenProcessesByClient(p_clientid integer)
 RETURNS TABLE (DelinquencyID integer, ClientID integer, GroupID integer, UnitID integer, UnitAccountID integer, AccountNumber varchar, ProcessID integer, StageID integer,
                TAcctID integer, DelinquencyDate timestamp, NextActionDate timestamp, ManualProcessOnly boolean, IsCurrent boolean, Address varchar, LastName varchar,
-               LotNumber varchar, DelinquentAmount numeric(19,4), VendorID integer)
+               LotNumber varchar, DelinquentAmount numeric(19,4), VendorID integer, CurrDisplayOrder integer)
 LANGUAGE sql AS $$
   SELECT r.DelinquencyID, r.ClientID, r.GroupID, r.UnitID, r.UnitAccountID, r.AccountNumber, r.ProcessID, r.StageID, r.TAcctID, r.DelinquencyDate, r.NextActionDate,
          r.ManualProcessOnly, r.IsCurrent, r.Address,
          (SELECT ct.LastName FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID WHERE l.UnitAccountID = r.UnitAccountID ORDER BY ct.ContactID LIMIT 1),
-         r.LotNumberSort::varchar, r.CurrentBal, r.VendorID
+         r.LotNumberSort::varchar, r.CurrentBal, r.VendorID, (SELECT s.DisplayOrder FROM DelinquencyStages s WHERE s.StageID = r.StageID)
   FROM payments_delinquency_rows() r WHERE r.ClientID = p_clientid AND r.Closed = 0 AND NOT r.IsDeleted ORDER BY r.AccountNumber, r.ProcessID;
 $$;
 
