@@ -865,7 +865,7 @@ SELECT p.ProcessID, n, c, o FROM DelinquencyProcesses p, (VALUES ('Reminder lett
 WHERE p.ProcessName = 'Standard collections';
 INSERT INTO Delinquencies (ProcessID, StageID, ClientID, GroupID, UnitID, UnitAccountID, DelinquencyDate, Closed)
 SELECT s.ProcessID, s.StageID, 1, 1, u, u, LOCALTIMESTAMP::date - 15, 0 FROM DelinquencyStages s, (VALUES (2, 'REM'), (3, 'FIN')) x(u, c)
-WHERE s.StageCode = x.c;
+WHERE s.StageCode = x.c AND s.ProcessID = (SELECT p.ProcessID FROM DelinquencyProcesses p WHERE p.ProcessName = 'Standard collections');
 INSERT INTO NotificationProcesses (ProcessName, ProcessType, IsDefaultProcess) VALUES ('Architectural review', 2, true);
 INSERT INTO ArcStatusTypes (StatusType, StatusText, ModifiedBy) VALUES (0, 'Under review', 1), (1, 'Approved', 1);
 INSERT INTO ArchitecturalStages (ProcessID, StageName, StageCode, Duration, ApprovalStage, StatusID, DisplayOrder)

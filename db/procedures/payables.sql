@@ -747,8 +747,9 @@ LANGUAGE sql STABLE AS $$
   WHERE l.VendorID = $1 ORDER BY t.ActivityType
 $$;
 
--- ucVendorInfo, frmVendorReportOptions: "EXEC LoadVendorActivityTypes" -> ActivityTypeID, ActivityType.
-CREATE OR REPLACE FUNCTION LoadVendorActivityTypes() RETURNS TABLE (ActivityTypeID integer, ActivityType varchar)
+-- ucVendorInfo, frmVendorReportOptions: "EXEC LoadVendorActivityTypes" -> the activity types as VendorTypeID, VendorType.
+DROP FUNCTION IF EXISTS LoadVendorActivityTypes();
+CREATE OR REPLACE FUNCTION LoadVendorActivityTypes() RETURNS TABLE (VendorTypeID integer, VendorType varchar)
 LANGUAGE sql STABLE AS $$ SELECT t.ActivityTypeID, t.ActivityType FROM VendorActivityTypes t WHERE NOT t.IsDeleted ORDER BY t.ActivityType $$;
 
 -- ucVendorInfo: "[SaveVendorActivityType]" @ActivityType, @UserID -> the new type's ID.
