@@ -295,12 +295,13 @@ $$;
 
 -- ucSearchOwner.LoadData: "EXEC LoadSearchData_Contacts <ClientID>, <ShowPriorOwners>, <UserID>" -> the homeowner
 -- rows its grid shows and its search boxes filter (ClientID 0: every client; prior owners only when asked).
+-- The columns keep the case of the names its settings list (ColumnList), which it compares as written.
 CREATE OR REPLACE FUNCTION LoadSearchData_Contacts(ClientID integer, ShowPriorOwners boolean, UserID integer)
-RETURNS TABLE (ContactID integer, UnitAccountID integer, UnitID integer, GroupID integer, ClientID integer, ClientName varchar, ClientCode varchar,
-  DisplayName text, FirstName1 varchar, MiddleInitial1 text, LastName1 varchar, FirstName2 text, MiddleInitial2 text, LastName2 text,
-  UnitAddress1 varchar, UnitAddress2 varchar, UnitCity varchar, UnitState varchar, UnitZipCode varchar, UnitNumber varchar, LotNumber integer,
-  MailingAddress1 varchar, MailingAddress2 text, MailingCity varchar, MailingState varchar, MailingZipCode varchar,
-  AccountNumber varchar, IsCurrent boolean, IsOwner boolean, IsOccupant boolean, IsRenter boolean)
+RETURNS TABLE ("ContactID" integer, "UnitAccountID" integer, "UnitID" integer, "GroupID" integer, "ClientID" integer, "ClientName" varchar, "ClientCode" varchar,
+  "DisplayName" text, "FirstName1" varchar, "MiddleInitial1" text, "LastName1" varchar, "FirstName2" text, "MiddleInitial2" text, "LastName2" text,
+  "UnitAddress1" varchar, "UnitAddress2" varchar, "UnitCity" varchar, "UnitState" varchar, "UnitZipCode" varchar, "UnitNumber" varchar, "LotNumber" integer,
+  "MailingAddress1" varchar, "MailingAddress2" text, "MailingCity" varchar, "MailingState" varchar, "MailingZipCode" varchar,
+  "AccountNumber" varchar, "IsCurrent" boolean, "IsOwner" boolean, "IsOccupant" boolean, "IsRenter" boolean)
 LANGUAGE sql STABLE AS $$
   SELECT s.ContactID, s.UnitAccountID, s.UnitID, s.GroupID, s.ClientID, s.ClientName, s.ClientCode, s.Owner, s.FirstName, ''::text, s.LastName, ''::text, ''::text, ''::text,
     s.Address, s.Address2, s.City, s.State, s.ZipCode, s.UnitNumber, s.LotNumber, s.MailingAddress1, ''::text, s.MailingCity, s.MailingState, s.MailingZipCode,
