@@ -608,7 +608,7 @@ namespace DevExpress.XtraGrid.Views.Base
             g.ReadOnly = !Editable;
             g.MultiSelect = OptionsSelection.MultiSelect;
         }
-        void ShowFocus()
+        internal void ShowFocus()
         {
             var g = GridControl?.Grid;
             if (g == null || syncing || IsLocked) return;
@@ -1185,13 +1185,18 @@ namespace DevExpress.XtraGrid.Views.Grid
                 RaiseCellValueChanging(g.CurrentCell.RowIndex, c, nv);
                 if (g.CurrentCell is DataGridViewCheckBoxCell) g.CommitEdit(DataGridViewDataErrorContexts.Commit);
             };
+            // as in the suite, only a user's click or key moves the focused row: the grid's own move to row 0 when its window
+            // is made or rebound (after these events) is undone, once done, to the row and selection the program set
+            bool rebinding = false;
+            EventHandler rebound = (s, e) => { if (!g.IsHandleCreated) return; rebinding = true; g.BeginInvoke((Action)(() => { rebinding = false; if (!g.IsDisposed) ShowFocus(); })); };
+            g.HandleCreated += rebound; g.BindingContextChanged += rebound;
             g.CurrentCellChanged += (s, e) =>
             {
-                if (g.CurrentCell == null) return;
+                if (g.CurrentCell == null || rebinding) return;
                 FocusedColumn = g.Columns[g.CurrentCell.ColumnIndex].Tag as GridColumn;
                 UserFocus(g.CurrentCell.RowIndex);
             };
-            g.SelectionChanged += (s, e) => UserSelection(g.SelectedRows.Cast<DataGridViewRow>().Select(r => r.Index));
+            g.SelectionChanged += (s, e) => { if (!rebinding) UserSelection(g.SelectedRows.Cast<DataGridViewRow>().Select(r => r.Index)); };
             g.CellMouseClick += (s, e) =>
             {
                 if (e.RowIndex < 0) return;
