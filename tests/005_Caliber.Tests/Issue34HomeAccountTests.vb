@@ -34,6 +34,7 @@ Public Class Issue34HomeAccountTests
                     Using host As New Form(), summary As New Caliber.frmUnitAccountTransactionAccounts(),
                           closer As New Timer With {.Interval = 500, .Enabled = True}
                         AddHandler closer.Tick, Sub()
+                                                    Array.ForEach(Application.OpenForms.OfType(Of Common_Objects.frmStatus)().Where(Function(f) f.Visible).ToArray(), Sub(f) f.Close())
                                                     Dim d = Application.OpenForms.OfType(Of Caliber.frmTransactionAccount)().FirstOrDefault(Function(f) f.Visible)
                                                     If d Is Nothing Then Return
                                                     shown = CType(d.GetType().GetField("mCurUnitTransactionAccount", Any).GetValue(d), Common_Objects.TransactionAccount)

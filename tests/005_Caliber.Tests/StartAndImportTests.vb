@@ -12,8 +12,9 @@ Public Module Sta
         Dim t As New Threading.Thread(Sub()
                                           Try
                                               ' The UI thread's context, as the program's message loop (My.Application) sets it: a
-                                              ' BackgroundWorker started here then reports back on this thread.
-                                              Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+                                              ' BackgroundWorker started here then reports back on this thread. (Mono's own
+                                              ' WindowsFormsSynchronizationContext posts to the process's first UI thread.)
+                                              Threading.SynchronizationContext.SetSynchronizationContext(New ThreadContext())
                                               body()
                                           Catch ex As Exception
                                               failure = ex
@@ -24,6 +25,25 @@ Public Module Sta
         t.Join()
         If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
     End Sub
+
+    ' Posts through a window of the thread that made it, so the call runs in that thread's message loop.
+    Private Class ThreadContext
+        Inherits Threading.SynchronizationContext
+        Private ReadOnly mWindow As New Control()
+        Public Sub New()
+            mWindow.CreateControl()
+            Dim handle As IntPtr = mWindow.Handle
+        End Sub
+        Public Overrides Sub Post(d As Threading.SendOrPostCallback, state As Object)
+            mWindow.BeginInvoke(d, state)
+        End Sub
+        Public Overrides Sub Send(d As Threading.SendOrPostCallback, state As Object)
+            mWindow.Invoke(d, state)
+        End Sub
+        Public Overrides Function CreateCopy() As Threading.SynchronizationContext
+            Return Me
+        End Function
+    End Class
 End Module
 
 ' The program's start as My.Application runs it: the splash screen, then the main window.
