@@ -387,11 +387,11 @@ namespace DevExpress.XtraGrid.Views.Base
         public DataRow GetDataRow(int rowHandle) => (GetRow(rowHandle) as DataRowView)?.Row;
         public object GetFocusedRow() => GetRow(focused);
         public DataRow GetFocusedDataRow() => GetDataRow(focused);
-        public object GetRowCellValue(int rowHandle, GridColumn column) => ListIndex(rowHandle) >= 0 ? GetListSourceRowCellValue(ListIndex(rowHandle), column) : null;
+        public object GetRowCellValue(int rowHandle, GridColumn column) { int i = ListIndex(rowHandle); return i >= 0 ? GetListSourceRowCellValue(i, column) : null; }
         public object GetRowCellValue(int rowHandle, string fieldName) => GetRowCellValue(rowHandle, Columns.ColumnByFieldName(fieldName) ?? new GridColumn { FieldName = fieldName });
         public object GetFocusedRowCellValue(GridColumn column) => GetRowCellValue(focused, column);
         public object GetFocusedRowCellValue(string fieldName) => GetRowCellValue(focused, fieldName);
-        public string GetRowCellDisplayText(int rowHandle, GridColumn column) => ListIndex(rowHandle) >= 0 ? GetListSourceDisplayText(ListIndex(rowHandle), column) : "";
+        public string GetRowCellDisplayText(int rowHandle, GridColumn column) { int i = ListIndex(rowHandle); return i >= 0 ? GetListSourceDisplayText(i, column) : ""; }
         public string GetRowCellDisplayText(int rowHandle, string fieldName) => GetRowCellDisplayText(rowHandle, Columns.ColumnByFieldName(fieldName));
         public object GetListSourceRowCellValue(int listSourceRowIndex, GridColumn column)
         {
@@ -430,8 +430,9 @@ namespace DevExpress.XtraGrid.Views.Base
         /// <summary>Writes a cell of the data source and raises CellValueChanged.</summary>
         public void SetRowCellValue(int rowHandle, GridColumn column, object value)
         {
-            if (ListIndex(rowHandle) < 0 || column == null) return;
-            object item = list[ListIndex(rowHandle)];
+            int index = ListIndex(rowHandle);
+            if (index < 0 || column == null) return;
+            object item = list[index];
             if (item is DataRowView drv) drv.Row[column.FieldName] = value ?? DBNull.Value;
             else
             {
