@@ -118,12 +118,12 @@ namespace System.Data.OleDb
             var inputs = all.Where(p => p.Direction == ParameterDirection.Input || p.Direction == ParameterDirection.InputOutput).ToList();
             if (c.CommandType == CommandType.StoredProcedure)
             {
-                cmd.CommandText = TSqlToPostgres.ProcedureCall(c.CommandText.Trim(), inputs.Select((p, i) => "@p" + i).ToArray(), ProcedureExists);
+                cmd.CommandText = TSqlToPostgres.ProcedureCall(c.CommandText.Trim(), inputs.Select((p, i) => "@p" + i).ToArray(), ProcedureOverloads);
                 for (int i = 0; i < inputs.Count; i++) cmd.Parameters.Add(ToNpgsql("p" + i, inputs[i]));
                 return cmd;
             }
             int marks = 0;
-            cmd.CommandText = ReplaceMarks(TSqlToPostgres.Rewrite(c.CommandText, ProcedureExists), ref marks);
+            cmd.CommandText = ReplaceMarks(TSqlToPostgres.Rewrite(c.CommandText, ProcedureOverloads), ref marks);
             if (marks > 0)
             {
                 if (marks > inputs.Count) throw new OleDbException("No value given for one or more required parameters.");
@@ -138,7 +138,7 @@ namespace System.Data.OleDb
 
         /// <summary>The overloads of the function of that name that the database holds (the data host's
         /// stored procedures are PostgreSQL functions); none when it holds none. Only found names are remembered.</summary>
-        private IList<TSqlToPostgres.Overload> ProcedureExists(string name)
+        private IList<TSqlToPostgres.Overload> ProcedureOverloads(string name)
         {
             var key = _cn.ConnectionString + "|" + name;
             if (KnownProcedures.TryGetValue(key, out var known)) return known;

@@ -58,25 +58,25 @@ namespace System.Data.OleDb
             ["111"] = "YYYY/MM/DD", ["112"] = "YYYYMMDD", ["120"] = "YYYY-MM-DD HH24:MI:SS", ["23"] = "YYYY-MM-DD"
         };
 
-        /// <summary>The command text as PostgreSQL runs it. procedureExists gives a procedure's overloads (none: the database does not hold it).</summary>
-        public static string Rewrite(string tsql, Func<string, IList<Overload>> procedureExists)
+        /// <summary>The command text as PostgreSQL runs it. procedureOverloads gives a procedure's overloads (none: the database does not hold it).</summary>
+        public static string Rewrite(string tsql, Func<string, IList<Overload>> procedureOverloads)
         {
             if (string.IsNullOrWhiteSpace(tsql)) return tsql ?? "";
             var t = Tokenize(tsql);
             Simple(t);
             Converts(t);
             Tops(t);
-            Execs(t, procedureExists);
+            Execs(t, procedureOverloads);
             return string.Concat(t.Select(x => x.Text));
         }
 
         /// <summary>How a stored procedure call is sent: a set-returning function call with the input parameters in order.
         /// PostgreSQL takes at most 100 arguments: a call with more hands them over as one text array
         /// (the function declares VARIADIC text[] and casts each element).</summary>
-        public static string ProcedureCall(string name, string[] argumentNames, Func<string, IList<Overload>> procedureExists)
+        public static string ProcedureCall(string name, string[] argumentNames, Func<string, IList<Overload>> procedureOverloads)
         {
             var n = ProcedureName(name);
-            var overloads = procedureExists(n);
+            var overloads = procedureOverloads(n);
             if (overloads.Count == 0) throw NotFound(name);
             if (argumentNames.Length > MaxArguments)
                 return "SELECT * FROM " + n + "(VARIADIC ARRAY[" + string.Join(", ", argumentNames.Select(a => a + "::text")) + "])";
@@ -326,7 +326,7 @@ namespace System.Data.OleDb
                 ? "'1900-01-01 " + arg.Substring(1) : arg;
 
         /// <summary>EXEC [@r =] name args -> SELECT * FROM name(args), also for a text that starts with a procedure's name.</summary>
-        private static void Execs(List<Tok> t, Func<string, IList<Overload>> procedureExists)
+        private static void Execs(List<Tok> t, Func<string, IList<Overload>> procedureOverloads)
         {
             int depth = 0;
             bool statementStart = true;
@@ -351,7 +351,7 @@ namespace System.Data.OleDb
                     nameEnd = Next(t, Next(t, nameEnd + 1) + 1);
                 var written = string.Concat(t.Skip(n).Take(nameEnd - n + 1).Select(y => y.Written));
                 var name = ProcedureName(written);
-                var overloads = procedureExists(name);
+                var overloads = procedureOverloads(name);
                 if (overloads.Count == 0) throw NotFound(written);
 
                 // The arguments run to ';', the end, or the next statement at this level.
