@@ -11,6 +11,14 @@ if [ ! -f "$key/values.xml" ]; then
   printf '<values>\n<value name="Install"\ntype="int">1</value>\n</values>\n' > "$key/values.xml"
 fi
 eval "$(bash db/setup.sh sample)"
+# SendGrid's service is not here: where SENDGRID_HOST names none, its stand-in (stubs/SendGrid) serves the mail
+# send and the bounce report's events (app.config sendGridEventsAPI) at localhost:5090, and stops with the program.
+appdata="${XDG_CONFIG_HOME:-$HOME/.config}/Caliber"
+if [ -z "${SENDGRID_HOST:-}" ]; then
+  mkdir -p "$appdata"
+  mono stubs/SendGrid/bin/Debug/SendGridStandIn.exe http://localhost:5090/ "$appdata/sendgrid-mail.jsonl" & sendgrid=$!
+  trap 'kill $sendgrid' EXIT
+fi
 # Every outside service the program calls is on this machine (the README's settings table).
 export SENDGRID_HOST="${SENDGRID_HOST:-http://localhost:5090}" CALIBER_HOADTS_URL="${CALIBER_HOADTS_URL:-http://localhost/hoadts/HOADTS.asmx}" \
   CALIBER_ALLIANCE_API_URL="${CALIBER_ALLIANCE_API_URL:-http://localhost/alliance/}"
@@ -18,7 +26,6 @@ export SENDGRID_HOST="${SENDGRID_HOST:-http://localhost:5090}" CALIBER_HOADTS_UR
 # the user's application data, $XDG_CONFIG_HOME or ~/.config under Mono). Where the user has none, it gets
 # the address of a feed file on this machine (the updater's XML appcast) that names the running version,
 # so the check runs here and finds nothing newer.
-appdata="${XDG_CONFIG_HOME:-$HOME/.config}/Caliber"
 if [ ! -f "$appdata/update-urls.json" ]; then
   version="$(monodis --assembly 005_Caliber/src/bin/Debug/Caliber.exe | sed -n 's/^Version: *//p')"
   mkdir -p "$appdata"
@@ -29,4 +36,4 @@ if [ ! -f "$appdata/update-urls.json" ]; then
 fi
 cd 005_Caliber/src/bin/Debug
 # The program is written for a US locale (its currency text, dates); Mono takes its culture from LANG.
-exec env LANG=en_US.UTF-8 MONO_IOMAP=all xvfb-run -a mono Caliber.exe "$@"
+env LANG=en_US.UTF-8 MONO_IOMAP=all xvfb-run -a mono Caliber.exe "$@"
