@@ -234,7 +234,7 @@ Partial Public Class frmMain
     For Each address As OutlookMailObject.EmailAddress In omo.Addresses
       Dim vData As New DataSet
       Try
-        vSQL = "EXEC FindRefIDAndRefTypeFromEmail " & xNullFunctions.sNull(address.Email)
+        vSQL = "EXEC FindRefIDAndRefTypeFromEmail " & xNullFunctions.sNull(address.Email, 1)
         If DT.SelectFill(vSQL, "REF", vData, e) Then 'Fills a dataset with data from a SELECT query.
           If vData.Tables("REF").Rows.Count > 0 Then
             vSuccess = True 'Found at least one match

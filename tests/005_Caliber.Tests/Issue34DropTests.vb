@@ -1,0 +1,55 @@
+Imports System.Drawing
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+' E-mail files dropped on the main window's e-mail drop button (pbEmailDrop), as the OS raises the drag on frmMain.
+Public Class Issue34DropTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Caliber.Globals.DT = mDB.Data
+        Common_Objects.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(0, AlmeVo.Enums.UserTypes.Employee, "manager", "Welcome1")
+        Dim er As String = ""
+        Assert.True(mDB.Data.Login(er), er)
+    End Sub
+
+    ' Two e-mails, from two homeowners, dropped together: each is saved, with its content, as a document of its sender.
+    <Fact>
+    Public Sub TwoEmailsDroppedOnTheEmailDropButton_AreSavedWithTheirSenders()
+        Dim files As String() = {"james.carter", "ana.silva"}.Select(Function(who)
+                                                                         Dim f As String = IO.Path.Combine(IO.Path.GetTempPath(), "drop-" & Guid.NewGuid().ToString("N").Substring(0, 8) & ".eml")
+                                                                         IO.File.WriteAllText(f, "From: <" & who & "@example.com>" & vbCrLf & "Subject: Gate" & vbCrLf & vbCrLf & "The gate is broken.")
+                                                                         Return f
+                                                                     End Function).ToArray()
+        Sta.Run(Sub()
+                    Dim main As New Caliber.frmMain()
+                    Using closer As New Timer With {.Interval = 200, .Enabled = True}
+                        AddHandler closer.Tick, Sub() Array.ForEach(Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Modal).ToArray(), Sub(d) d.Close())
+                        GetType(Caliber.frmMain).GetField("bStartUp", Any).SetValue(main, False)
+                        main.Show()
+                        Application.DoEvents()
+                        Dim button As Rectangle = main.pbEmailDrop.Links(0).ScreenBounds
+                        Dim data As New DataObject(DataFormats.FileDrop, files)
+                        For Each raise In {"OnDragEnter", "OnDragOver", "OnDragDrop"}
+                            Dim e As New DragEventArgs(data, 0, button.X + button.Width \ 2, button.Y + button.Height \ 2, DragDropEffects.Copy, DragDropEffects.None)
+                            GetType(Form).GetMethod(raise, Any).Invoke(main, {e})
+                            If raise = "OnDragOver" Then Assert.Equal(DragDropEffects.Copy, e.Effect)
+                        Next
+                        main.Close()
+                    End Using
+                End Sub)
+        Dim er As String = "", ids As New List(Of Integer)
+        For Each f In files
+            Dim id As Integer
+            Assert.True(mDB.Data.SelectScalarInteger("SELECT ItemID FROM Documents WHERE ItemType = 24 AND length(DocBlob) = " & New IO.FileInfo(f).Length & " AND DocTitle = '" & IO.Path.GetFileName(f) & "'", id, er), er)
+            ids.Add(id)
+        Next
+        Assert.Equal({1, 2}, ids.ToArray())
+    End Sub
+End Class
