@@ -624,12 +624,13 @@ Partial Public Class ucDXContact
     End Sub
 
     ''' <summary>
-    ''' Names the login history boxes after the people, and shows the second login and second
-    ''' birth date only when a second person is named.
+    ''' Names the login history boxes after the people, shows the owner's login once the contact is
+    ''' named, and the second login and second birth date only when a second person is named.
     ''' </summary>
     Private Sub ShowBasedOnNames()
         Dim name1 As String = Trim(txtFirstName1.Text & " " & txtLastName1.Text)
         Dim name2 As String = Trim(txtFirstName2.Text & " " & txtLastName2.Text)
+        Panel1.Visible = name1 <> "" OrElse (rEntity.Checked AndAlso txtEntity.Text <> "")
         If name1 = "" Then name1 = If(rEntity.Checked AndAlso txtEntity.Text <> "", txtEntity.Text, "Contact 1")
         Dim hasSecond As Boolean = rPerson.Checked AndAlso name2 <> ""
         lblLoginContact1.Text = "Login History (" & name1 & "):"

@@ -528,18 +528,23 @@ LANGUAGE sql STABLE AS $$
   ORDER BY g.UsageDate DESC
 $$;
 
--- Functions.ValidateUsernameUniqueness: @RefType, @RefID, @Username; @IsGood, @Suggestion out. The name is good
--- when no other login holds it; else a free name with a number is suggested.
+-- Functions.ValidateUsernameUniqueness: @RefType (ucDXContact: 0 the contact's first user ID, 1 its second), @RefID (the
+-- ContactID), @Username; @IsGood, @Suggestion out. The name is good when no login and no contact's saved user ID holds it,
+-- but the one of this contact's field; else a free name with a number is suggested.
 CREATE OR REPLACE FUNCTION ValidateUsernameUniqueness(RefType integer, RefID integer, Username varchar, OUT IsGood boolean, OUT Suggestion varchar)
 LANGUAGE plpgsql STABLE AS $$
-DECLARE n integer := 1;
+DECLARE n integer := 1; own integer;
 BEGIN
-  IsGood := NOT EXISTS (SELECT 1 FROM Logins l WHERE lower(l.Username) = lower($3) AND NOT l.IsDeleted AND NOT (l.UserType = $1 AND l.RefID = $2));
-  Suggestion := '';
-  IF NOT IsGood THEN
-    WHILE EXISTS (SELECT 1 FROM Logins l WHERE lower(l.Username) = lower($3 || n) AND NOT l.IsDeleted) LOOP n := n + 1; END LOOP;
+  SELECT CASE WHEN $1 = 1 THEN c.LoginID2 ELSE c.LoginID1 END INTO own FROM Contacts c WHERE c.ContactID = $2;
+  Suggestion := $3;
+  WHILE EXISTS (SELECT 1 FROM Logins l WHERE lower(l.Username) = lower(Suggestion) AND NOT l.IsDeleted AND l.LoginID IS DISTINCT FROM own)
+     OR EXISTS (SELECT 1 FROM Contacts c WHERE NOT c.IsDeleted AND ((lower(c.Username1) = lower(Suggestion) AND NOT (c.ContactID = $2 AND $1 = 0))
+                                                                OR (lower(c.Username2) = lower(Suggestion) AND NOT (c.ContactID = $2 AND $1 = 1)))) LOOP
     Suggestion := $3 || n;
-  END IF;
+    n := n + 1;
+  END LOOP;
+  IsGood := Suggestion = $3;
+  IF IsGood THEN Suggestion := ''; END IF;
 END $$;
 
 -- Data.ChangePassword: UpdatePassword @RefID, @UserType, @NewPassword (the ENCRYPT64 form) on the user's login.

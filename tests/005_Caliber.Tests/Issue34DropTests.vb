@@ -3,7 +3,8 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' E-mail files dropped on the main window's e-mail drop button (pbEmailDrop), as the OS raises the drag on frmMain.
+' E-mail files dropped on the main window's e-mail drop button (pbEmailDrop), as the OS raises the drag on frmMain;
+' the owner's login on an owner account's Security page (ucDXContact).
 Public Class Issue34DropTests
     Implements IClassFixture(Of LocalDatabase)
 
@@ -51,5 +52,25 @@ Public Class Issue34DropTests
             ids.Add(id)
         Next
         Assert.Equal({1, 2}, ids.ToArray())
+    End Sub
+
+    ' The owner account's contact (James Carter) on its Security page: the owner's login shows, and a user ID another
+    ' user holds (the manager's), typed there, is refused on leaving it: the free one suggested is taken instead.
+    <Fact>
+    Public Sub OwnersLogin_ShowsAndRefusesAUserIDThatIsTaken()
+        Dim owner = Common_Objects.CommonFunctions.GetPrimaryContactByUnitAccount(1, mDB.Data)
+        Sta.Run(Sub()
+                    Using host As New Form(), uc As New Caliber.ucDXContact(), answerer As New Timer With {.Interval = 200, .Enabled = True}
+                        AddHandler answerer.Tick, Sub() Array.ForEach(Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Modal).ToArray(), Sub(d) d.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Yes").PerformClick())
+                        host.Controls.Add(uc)
+                        host.Show()
+                        uc.LoadContact(owner, 1, False, False)
+                        uc.tabMain.SelectedTabPage = uc.pSecurity
+                        Assert.True(uc.txtOwnerUserID.Visible)
+                        uc.txtOwnerUserID.Text = "manager"
+                        GetType(Caliber.ucDXContact).GetMethod("txtOwnerUserID_Leave", Any).Invoke(uc, {uc.txtOwnerUserID, EventArgs.Empty})
+                        Assert.Equal("manager1", uc.txtOwnerUserID.Text)
+                    End Using
+                End Sub)
     End Sub
 End Class
