@@ -958,12 +958,13 @@ $$;
 -- (CorporateCostCenterID), the item's amounts, expense account and cost center, the corporate payee vendor
 -- (PayeeID, PayeeName), the client's AP account and basis, the bank account of its last payment, and the
 -- last posting date of the record for the client.
+DROP FUNCTION IF EXISTS MCB_LoadBillingRecordsForPosting();
 CREATE OR REPLACE FUNCTION MCB_LoadBillingRecordsForPosting()
-RETURNS TABLE (MCBClientID integer, ClientID integer, ClientName varchar, ClientCode varchar, ARBasis integer, BillingRecordID integer,
-  BillingItemID integer, BillingType text, Description text, CalcType integer, Amount numeric(19,4), AmountPer numeric(19,4),
-  Quantity numeric(19,4), Floor numeric(19,4), TotalAmount numeric(19,4), GLAccountID integer, CostCenterID integer,
-  CorporateCostCenterID integer, PostingCodeID integer, TAcctID integer, PayeeID integer, PayeeName varchar, APGLAccountID integer,
-  APBasis integer, LastPaymentGLAccountID integer, LastPostedDate timestamp)
+RETURNS TABLE ("MCBClientID" integer, "ClientID" integer, "ClientName" varchar, "ClientCode" varchar, "ARBasis" integer, "BillingRecordID" integer,
+  "BillingItemID" integer, "BillingType" text, "Description" text, "CalcType" integer, "Amount" numeric(19,4), "AmountPer" numeric(19,4),
+  "Quantity" numeric(19,4), "Floor" numeric(19,4), "TotalAmount" numeric(19,4), "GLAccountID" integer, "CostCenterID" integer,
+  "CorporateCostCenterID" integer, "PostingCodeID" integer, "TAcctID" integer, "PayeeID" integer, "PayeeName" varchar, "APGLAccountID" integer,
+  "APBasis" integer, "LastPaymentGLAccountID" integer, "LastPostedDate" timestamp)
 LANGUAGE sql STABLE AS $$
   WITH corp AS (SELECT c.ClientID, c.ARBasis FROM Clients c WHERE c.MainModule = 5 AND NOT c.IsDeleted ORDER BY c.ClientID LIMIT 1),
        payee AS (SELECT v.VendorID, v.CompanyName FROM Vendors v WHERE v.CorporateAccountingPayee AND NOT coalesce(v.IsDeleted, false) ORDER BY v.VendorID LIMIT 1)

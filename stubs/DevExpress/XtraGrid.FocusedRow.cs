@@ -85,7 +85,8 @@ namespace DevExpress.XtraGrid.Views.Grid
                 var info = new GridCellInfo { RowHandle = rowHandle, Column = column };
                 var g = view?.GridControl?.Grid;
                 var col = g?.Columns.Cast<DataGridViewColumn>().FirstOrDefault(c => c.Tag == column);
-                if (col != null && rowHandle >= 0 && rowHandle < g.RowCount) info.Bounds = g.GetCellDisplayRectangle(col.Index, rowHandle, false);
+                int at = view.GridRowOf(rowHandle);
+                if (col != null && at >= 0 && at < g.RowCount) info.Bounds = g.GetCellDisplayRectangle(col.Index, at, false);
                 return info;
             }
         }

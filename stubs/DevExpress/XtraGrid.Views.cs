@@ -239,6 +239,7 @@ namespace DevExpress.XtraGrid.Views.Base
             if (newRow != null && (list.IndexOf(newRow) < 0 || newRow is DataRowView nd && !nd.IsNew)) { entered = newRow; newRow = null; }
             bool onNewRow = focused == GridControl.NewItemRowHandle;
             int prevFocusedSource = focused >= 0 && focused < rows.Count ? rows[focused] : onNewRow && entered != null ? list.IndexOf(entered) : -1;
+            int prevGroup = IsGroupRow(focused) ? focused : 0;
             entered = null;
             int prevCount = rows.Count;
             var selSources = selected.Where(h => h >= 0 && h < rows.Count).Select(h => rows[h]).ToList();
@@ -260,12 +261,14 @@ namespace DevExpress.XtraGrid.Views.Base
                 if (visible) rows.Add(i);
             }
             if (server == null) SortRows();
+            BuildGroups();
             selected.Clear();
             foreach (var s in selSources) { int h = rows.IndexOf(s); if (h >= 0) selected.Add(h); }
             int newFocus = resetFocus || prevFocusedSource < 0 ? (rows.Count > 0 ? 0 : GridControl.InvalidRowHandle) : rows.IndexOf(prevFocusedSource);
             if (newFocus < 0 && rows.Count > 0) newFocus = Math.Min(Math.Max(focused, 0), rows.Count - 1);
             if (rows.Count == 0) newFocus = GridControl.InvalidRowHandle;
             if (onNewRow && !resetFocus && prevFocusedSource < 0 && NewRowVisible) newFocus = GridControl.NewItemRowHandle;
+            if (prevGroup != 0 && !resetFocus && IsGroupRow(prevGroup)) newFocus = prevGroup;
             SyncGrid();
             int prev = focused;
             focused = newFocus;
@@ -304,7 +307,7 @@ namespace DevExpress.XtraGrid.Views.Base
         }
         void SortRows()
         {
-            var sortCols = Columns.Cast<GridColumn>().Where(c => c.SortOrder != ColumnSortOrder.None).OrderBy(c => c.SortIndex).ToList();
+            var sortCols = GroupedColumns.Concat(Columns.Cast<GridColumn>().Where(c => c.SortOrder != ColumnSortOrder.None && c.GroupIndex < 0).OrderBy(c => c.SortIndex)).ToList();
             if (sortCols.Count == 0) return;
             StartSorting?.Invoke(this, EventArgs.Empty);
             var arr = rows.ToArray();
@@ -353,7 +356,7 @@ namespace DevExpress.XtraGrid.Views.Base
 
         // ---- rows and values ----
         /// <summary>The rows shown, the new item row among them.</summary>
-        public int RowCount => rows.Count + (NewRowVisible ? 1 : 0);
+        public int RowCount => ShownCount + (NewRowVisible ? 1 : 0);
         public int DataRowCount => rows.Count;
         // ---- the new item row: the empty row after the rows, where the user types a new row ----
         /// <summary>Whether the view shows the new item row (GridView: NewItemRowPosition; the row is shown last).</summary>
@@ -362,8 +365,8 @@ namespace DevExpress.XtraGrid.Views.Base
         internal object newRow; object entered; // the item typed into the new item row (in the list, not yet entered); the one just entered
         int ListIndex(int rowHandle) => IsValidRowHandle(rowHandle) ? rows[rowHandle] : rowHandle == GridControl.NewItemRowHandle && newRow != null ? list.IndexOf(newRow) : -1;
         /// <summary>The grid row that shows a row handle (the new item row: the last).</summary>
-        internal int GridRowOf(int rowHandle) => rowHandle == GridControl.NewItemRowHandle && NewRowVisible ? rows.Count : rowHandle;
-        internal int HandleOfGridRow(int index) => index == rows.Count && NewRowVisible ? GridControl.NewItemRowHandle : index;
+        internal int GridRowOf(int rowHandle) => rowHandle == GridControl.NewItemRowHandle && NewRowVisible ? ShownCount : shown != null ? shown.IndexOf(rowHandle) : rowHandle;
+        internal int HandleOfGridRow(int index) => index == ShownCount && NewRowVisible ? GridControl.NewItemRowHandle : shown != null && index >= 0 && index < shown.Count ? shown[index] : index;
         /// <summary>Enters the row typed into the new item row into the data source; it becomes a row of the view.</summary>
         void EndNewRow()
         {
@@ -381,8 +384,8 @@ namespace DevExpress.XtraGrid.Views.Base
         /// <summary>The view's filter; its NonColumnFilter is the ActiveFilterString.</summary>
         public ViewFilter ActiveFilter => viewFilter ?? (viewFilter = new ViewFilter(this));
         public int GetRowHandle(int dataSourceIndex) { int h = rows.IndexOf(dataSourceIndex); return h < 0 ? GridControl.InvalidRowHandle : h; }
-        public int GetVisibleIndex(int rowHandle) => IsValidRowHandle(rowHandle) ? rowHandle : -1;
-        public int GetVisibleRowHandle(int visibleIndex) => IsValidRowHandle(visibleIndex) ? visibleIndex : GridControl.InvalidRowHandle;
+        public int GetVisibleIndex(int rowHandle) => IsValidRowHandle(rowHandle) || IsGroupRow(rowHandle) ? GridRowOf(rowHandle) : -1;
+        public int GetVisibleRowHandle(int visibleIndex) => visibleIndex >= 0 && visibleIndex < ShownCount ? HandleOfGridRow(visibleIndex) : GridControl.InvalidRowHandle;
         public object GetRow(int rowHandle) { int i = ListIndex(rowHandle); return i >= 0 ? list[i] : null; }
         public DataRow GetDataRow(int rowHandle) => (GetRow(rowHandle) as DataRowView)?.Row;
         public object GetFocusedRow() => GetRow(focused);
@@ -477,7 +480,7 @@ namespace DevExpress.XtraGrid.Views.Base
             get => focused;
             set
             {
-                if (value != GridControl.InvalidRowHandle && !IsValidRowHandle(value) && !(value == GridControl.NewItemRowHandle && NewRowVisible)) value = rows.Count > 0 ? Math.Max(0, Math.Min(value, rows.Count - 1)) : GridControl.InvalidRowHandle;
+                if (value != GridControl.InvalidRowHandle && !IsValidRowHandle(value) && !IsGroupRow(value) && !(value == GridControl.NewItemRowHandle && NewRowVisible)) value = rows.Count > 0 ? Math.Max(0, Math.Min(value, rows.Count - 1)) : GridControl.InvalidRowHandle;
                 if (value == focused) return;
                 if (newRow != null && focused == GridControl.NewItemRowHandle) { int source = value >= 0 && value < rows.Count ? rows[value] : -1; EndNewRow(); if (source >= 0) value = rows.IndexOf(source); if (value == focused) return; }
                 int prev = focused;
@@ -546,10 +549,11 @@ namespace DevExpress.XtraGrid.Views.Base
         public void MakeRowVisible(int rowHandle) => MakeRowVisible(rowHandle, false);
         public void MakeRowVisible(int rowHandle, bool invalidate)
         {
-            if (GridControl == null || !IsValidRowHandle(rowHandle)) return;
+            int at = GridRowOf(rowHandle);
+            if (GridControl == null || !IsValidRowHandle(rowHandle) || at < 0) return;
             var g = GridControl.Grid;
-            if (g.Rows[rowHandle].Displayed) return;
-            try { g.FirstDisplayedScrollingRowIndex = rowHandle; } catch (InvalidOperationException) { }
+            if (g.Rows[at].Displayed) return;
+            try { g.FirstDisplayedScrollingRowIndex = at; } catch (InvalidOperationException) { }
         }
         internal bool pushing;
         public bool PostEditor() { if (!pushing) GridControl?.Grid.EndEdit(); return true; }
@@ -574,7 +578,7 @@ namespace DevExpress.XtraGrid.Views.Base
             syncing = true;
             try
             {
-                var vis = Columns.Cast<GridColumn>().Where(c => c.Visible).OrderBy(c => c.VisibleIndex).ToList();
+                var vis = Columns.Cast<GridColumn>().Where(c => c.Visible && (c.GroupIndex < 0 || GroupedColumnsShown)).OrderBy(c => c.VisibleIndex).ToList();
                 bool same = g.Columns.Count == vis.Count && vis.Select((c, i) => g.Columns[i].Tag == c).All(x => x);
                 if (!same)
                 {
@@ -604,6 +608,7 @@ namespace DevExpress.XtraGrid.Views.Base
             }
             finally { syncing = false; }
         }
+        internal virtual bool GroupedColumnsShown => true;
         internal virtual void ApplyOptions(DataGridView g)
         {
             g.ReadOnly = !Editable;
@@ -634,7 +639,7 @@ namespace DevExpress.XtraGrid.Views.Base
             bool was = syncing; syncing = true;
             try
             {
-                for (int i = 0; i < g.RowCount; i++) { bool s = selected.Contains(i); if (g.Rows[i].Selected != s) g.Rows[i].Selected = s; }
+                for (int i = 0; i < g.RowCount; i++) { bool s = selected.Contains(HandleOfGridRow(i)); if (g.Rows[i].Selected != s) g.Rows[i].Selected = s; }
             }
             finally { syncing = was; }
         }
@@ -1058,7 +1063,6 @@ namespace DevExpress.XtraGrid.Views.Grid
         public int DetailHeight { get; set; } = 350;
         public int FixedLineWidth { get; set; } = 2;
         public Form CustomizationForm { get; private set; }
-        public int GroupCount => 0;
         internal override bool NewItemRowShown => OptionsView.NewItemRowPosition != NewItemRowPosition.None && Editable && OptionsBehavior.AllowAddRows != DefaultBoolean.False && list is IBindingList b && b.AllowNew;
         public event RowClickEventHandler RowClick;
         public event RowCellClickEventHandler RowCellClick;
@@ -1090,7 +1094,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             var g = GridControl.Grid;
             var col = g.Columns.Cast<DataGridViewColumn>().FirstOrDefault(c => !c.ReadOnly && c.Visible);
             if (col == null) return;
-            g.CurrentCell = g.Rows[FocusedRowHandle].Cells[col.Index];
+            g.CurrentCell = g.Rows[GridRowOf(FocusedRowHandle)].Cells[col.Index];
             ShowEditor();
         }
         /// <summary>Raised for each footer cell the view draws (this view draws no footer).</summary>
@@ -1102,8 +1106,6 @@ namespace DevExpress.XtraGrid.Views.Grid
         public event ShowingPopupEditFormEventHandler ShowingPopupEditForm;
 
         public bool IsFindPanelVisible => IsFindPanelVisibleCore || OptionsFind.AlwaysVisible;
-        public bool IsGroupRow(int rowHandle) => rowHandle < 0 && rowHandle != GridControl.InvalidRowHandle && rowHandle > GridControl.AutoFilterRowHandle;
-        public void ExpandAllGroups() { }
         public Rectangle ViewRect => GridControl == null ? Rectangle.Empty : GridControl.ClientRectangle;
         public int[] GetSelectedCells() => GetSelectedRows();
 
@@ -1117,9 +1119,9 @@ namespace DevExpress.XtraGrid.Views.Grid
             if (h.ColumnIndex >= 0 && h.ColumnIndex < g.Columns.Count) hi.Column = g.Columns[h.ColumnIndex].Tag as GridColumn;
             switch (h.Type)
             {
-                case DataGridViewHitTestType.Cell: hi.HitTest = GridHitTest.RowCell; hi.RowHandle = h.RowIndex; break;
+                case DataGridViewHitTestType.Cell: hi.HitTest = GridHitTest.RowCell; hi.RowHandle = HandleOfGridRow(h.RowIndex); break;
                 case DataGridViewHitTestType.ColumnHeader: hi.HitTest = GridHitTest.Column; break;
-                case DataGridViewHitTestType.RowHeader: hi.HitTest = GridHitTest.RowIndicator; hi.RowHandle = h.RowIndex; break;
+                case DataGridViewHitTestType.RowHeader: hi.HitTest = GridHitTest.RowIndicator; hi.RowHandle = HandleOfGridRow(h.RowIndex); break;
                 default: hi.HitTest = GridHitTest.EmptyRow; break;
             }
             return hi;
@@ -1132,6 +1134,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             if (hooked != grid) Hook(grid);
             base.AttachTo(grid);
         }
+        internal override bool GroupedColumnsShown => OptionsView.ShowGroupedColumns;
         internal override void ApplyOptions(DataGridView g)
         {
             base.ApplyOptions(g);
@@ -1171,11 +1174,12 @@ namespace DevExpress.XtraGrid.Views.Grid
                 pushing = true; // the editor's value is being posted: a PostEditor from a handler has nothing more to post
                 try { SetRowCellValue(h, c, v); } finally { pushing = false; }
             };
-            g.RowValidating += (s, e) => { if (e.RowIndex < rows.Count && !syncing && !RaiseLeavingRow(e.RowIndex)) e.Cancel = true; };
+            g.RowValidating += (s, e) => { if (IsValidRowHandle(HandleOfGridRow(e.RowIndex)) && !syncing && !RaiseLeavingRow(HandleOfGridRow(e.RowIndex))) e.Cancel = true; };
             g.CellBeginEdit += (s, e) =>
             {
-                if (CustomRowCellEdit == null || e.RowIndex >= rows.Count || !(g.Columns[e.ColumnIndex].Tag is GridColumn c)) return;
-                var a = new CustomRowCellEditEventArgs(e.RowIndex, c, c.ColumnEdit);
+                if (IsGroupRow(HandleOfGridRow(e.RowIndex))) { e.Cancel = true; return; }
+                if (CustomRowCellEdit == null || e.RowIndex >= ShownCount || !(g.Columns[e.ColumnIndex].Tag is GridColumn c)) return;
+                var a = new CustomRowCellEditEventArgs(HandleOfGridRow(e.RowIndex), c, c.ColumnEdit);
                 CustomRowCellEdit(this, a);
                 ActiveCellEdit = a.RepositoryItem;
             };
@@ -1183,7 +1187,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             {
                 if (!g.IsCurrentCellDirty || g.CurrentCell == null || !(g.Columns[g.CurrentCell.ColumnIndex].Tag is GridColumn c)) return;
                 object nv = g.CurrentCell.EditedFormattedValue;
-                RaiseCellValueChanging(g.CurrentCell.RowIndex, c, nv);
+                RaiseCellValueChanging(HandleOfGridRow(g.CurrentCell.RowIndex), c, nv);
                 if (g.CurrentCell is DataGridViewCheckBoxCell) g.CommitEdit(DataGridViewDataErrorContexts.Commit);
             };
             // as in the suite, only a user's click or key moves the focused row: the grid's own move to row 0 when its window
@@ -1197,14 +1201,17 @@ namespace DevExpress.XtraGrid.Views.Grid
                 FocusedColumn = g.Columns[g.CurrentCell.ColumnIndex].Tag as GridColumn;
                 UserFocus(g.CurrentCell.RowIndex);
             };
-            g.SelectionChanged += (s, e) => { if (!rebinding) UserSelection(g.SelectedRows.Cast<DataGridViewRow>().Select(r => r.Index)); };
+            g.SelectionChanged += (s, e) => { if (!rebinding) UserSelection(g.SelectedRows.Cast<DataGridViewRow>().Select(r => HandleOfGridRow(r.Index))); };
             g.CellMouseClick += (s, e) =>
             {
                 if (e.RowIndex < 0) return;
                 var c = e.ColumnIndex >= 0 ? g.Columns[e.ColumnIndex].Tag as GridColumn : null;
-                RowCellClick?.Invoke(this, new RowCellClickEventArgs(new DXMouseEventArgs(e.Button, e.Clicks, e.X, e.Y, e.Delta), e.RowIndex, c, c == null ? null : GetRowCellValue(e.RowIndex, c)));
-                RowClick?.Invoke(this, new RowClickEventArgs(new DXMouseEventArgs(e.Button, e.Clicks, e.X, e.Y, e.Delta), e.RowIndex) { HitInfo = CalcHitInfo(g.PointToClient(Cursor.Position)) });
+                int h = HandleOfGridRow(e.RowIndex);
+                RowCellClick?.Invoke(this, new RowCellClickEventArgs(new DXMouseEventArgs(e.Button, e.Clicks, e.X, e.Y, e.Delta), h, c, c == null ? null : GetRowCellValue(h, c)));
+                RowClick?.Invoke(this, new RowClickEventArgs(new DXMouseEventArgs(e.Button, e.Clicks, e.X, e.Y, e.Delta), h) { HitInfo = CalcHitInfo(g.PointToClient(Cursor.Position)) });
             };
+            g.CellMouseDoubleClick += (s, e) => { if (e.RowIndex >= 0) ToggleGroup(HandleOfGridRow(e.RowIndex)); };
+            g.RowPostPaint += (s, e) => { if (IsGroupRow(HandleOfGridRow(e.RowIndex))) PaintGroupRow(e, HandleOfGridRow(e.RowIndex)); };
             g.ColumnHeaderMouseClick += (s, e) =>
             {
                 if (e.Button != MouseButtons.Left || !(g.Columns[e.ColumnIndex].Tag is GridColumn c)) return;
@@ -1247,9 +1254,10 @@ namespace DevExpress.XtraGrid.Views.Grid
             };
             g.RowPrePaint += (s, e) =>
             {
-                if (RowStyle == null || e.RowIndex >= rows.Count) return;
+                int h = HandleOfGridRow(e.RowIndex);
+                if (RowStyle == null || !IsValidRowHandle(h)) return;
                 var a = new AppearanceObject { BackColor = g.DefaultCellStyle.BackColor, ForeColor = g.DefaultCellStyle.ForeColor, Font = g.Font };
-                var rs = new RowStyleEventArgs(e.RowIndex, a, IsRowSelected(e.RowIndex) ? GridRowCellState.Selected : GridRowCellState.Default);
+                var rs = new RowStyleEventArgs(h, a, IsRowSelected(h) ? GridRowCellState.Selected : GridRowCellState.Default);
                 RowStyle(this, rs);
                 var st = g.Rows[e.RowIndex].DefaultCellStyle;
                 if (a.Options.UseBackColor || !a.BackColor.IsEmpty) st.BackColor = a.BackColor;
@@ -1258,10 +1266,12 @@ namespace DevExpress.XtraGrid.Views.Grid
             };
             g.CellPainting += (s, e) =>
             {
-                if (e.ColumnIndex < 0 && e.RowIndex >= 0 && e.RowIndex < rows.Count && CustomDrawRowIndicator != null)
+                int h = e.RowIndex < 0 ? e.RowIndex : HandleOfGridRow(e.RowIndex);
+                if (IsGroupRow(h)) { using (var b = new SolidBrush(SystemColors.Control)) e.Graphics.FillRectangle(b, e.CellBounds); e.Handled = true; return; }
+                if (e.ColumnIndex < 0 && IsValidRowHandle(h) && CustomDrawRowIndicator != null)
                 {
                     var ia = new RowIndicatorCustomDrawEventArgs(new GraphicsCache(e.Graphics), e.CellBounds,
-                        new AppearanceObject { BackColor = e.CellStyle.BackColor, ForeColor = e.CellStyle.ForeColor, Font = e.CellStyle.Font }, e.RowIndex);
+                        new AppearanceObject { BackColor = e.CellStyle.BackColor, ForeColor = e.CellStyle.ForeColor, Font = e.CellStyle.Font }, h);
                     ia.Info.DisplayText = (e.RowIndex + 1).ToString(CultureInfo.CurrentCulture);
                     CustomDrawRowIndicator(this, ia);
                     e.Handled = ia.Handled;
@@ -1277,22 +1287,22 @@ namespace DevExpress.XtraGrid.Views.Grid
                     e.Handled = ha.Handled;
                     return;
                 }
-                if (e.ColumnIndex < 0 || e.RowIndex >= rows.Count || !(g.Columns[e.ColumnIndex].Tag is GridColumn col)) return;
+                if (e.ColumnIndex < 0 || !IsValidRowHandle(h) || !(g.Columns[e.ColumnIndex].Tag is GridColumn col)) return;
                 var app = new AppearanceObject { BackColor = e.CellStyle.BackColor, ForeColor = e.CellStyle.ForeColor, Font = e.CellStyle.Font };
-                var cs = new RowCellStyleEventArgs(e.RowIndex, col, app);
-                ApplyFormatRules(e.RowIndex, col, app);
+                var cs = new RowCellStyleEventArgs(h, col, app);
+                ApplyFormatRules(h, col, app);
                 RowCellStyle?.Invoke(this, cs);
                 e.CellStyle.BackColor = app.BackColor; e.CellStyle.ForeColor = app.ForeColor;
                 if (app.Font != null) e.CellStyle.Font = app.Font;
-                var args = new RowCellCustomDrawEventArgs(new GraphicsCache(e.Graphics), e.CellBounds, app, e.RowIndex, col, GetRowCellValue(e.RowIndex, col), Convert.ToString(e.FormattedValue));
+                var args = new RowCellCustomDrawEventArgs(new GraphicsCache(e.Graphics), e.CellBounds, app, h, col, GetRowCellValue(h, col), Convert.ToString(e.FormattedValue));
                 var pe = e;
                 args.DefaultPainter = () => pe.Paint(pe.CellBounds, DataGridViewPaintParts.All);
                 if (RaiseCustomDrawCell(args)) e.Handled = true;
             };
             g.RowHeightInfoNeeded += (s, e) =>
             {
-                if (CalcRowHeight == null || e.RowIndex >= rows.Count) return;
-                var a = new RowHeightEventArgs(e.RowIndex, e.Height);
+                if (CalcRowHeight == null || !IsValidRowHandle(HandleOfGridRow(e.RowIndex))) return;
+                var a = new RowHeightEventArgs(HandleOfGridRow(e.RowIndex), e.Height);
                 CalcRowHeight(this, a);
                 e.Height = Math.Max(a.RowHeight, 2);
             };
