@@ -366,7 +366,7 @@ namespace DevExpress.XtraGrid.Views.Base
         int ListIndex(int rowHandle) => IsValidRowHandle(rowHandle) ? rows[rowHandle] : rowHandle == GridControl.NewItemRowHandle && newRow != null ? list.IndexOf(newRow) : -1;
         /// <summary>The grid row that shows a row handle (the new item row: the last).</summary>
         internal int GridRowOf(int rowHandle) => rowHandle == GridControl.NewItemRowHandle && NewRowVisible ? ShownCount : shown != null ? shown.IndexOf(rowHandle) : rowHandle;
-        internal int HandleOfGridRow(int index) => index == ShownCount && NewRowVisible ? GridControl.NewItemRowHandle : shown != null && index >= 0 && index < shown.Count ? shown[index] : index;
+        internal int HandleOfGridRow(int index) => index == ShownCount && NewRowVisible ? GridControl.NewItemRowHandle : shown == null ? index : index >= 0 && index < shown.Count ? shown[index] : GridControl.InvalidRowHandle;
         /// <summary>Enters the row typed into the new item row into the data source; it becomes a row of the view.</summary>
         void EndNewRow()
         {
@@ -1266,7 +1266,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             };
             g.CellPainting += (s, e) =>
             {
-                int h = e.RowIndex < 0 ? e.RowIndex : HandleOfGridRow(e.RowIndex);
+                int h = e.RowIndex < 0 ? GridControl.InvalidRowHandle : HandleOfGridRow(e.RowIndex);
                 if (IsGroupRow(h)) { using (var b = new SolidBrush(SystemColors.Control)) e.Graphics.FillRectangle(b, e.CellBounds); e.Handled = true; return; }
                 if (e.ColumnIndex < 0 && IsValidRowHandle(h) && CustomDrawRowIndicator != null)
                 {
