@@ -22,13 +22,13 @@
     ServiceRequests = 10
         ' Names the 005 (Caliber) files use.
         Arc = Architectural
-        Archive = 11
+        Archive = Architectural
         Borrower = 12
         Critical = 13
         Hydra = 14
         MCB = 15
-        Servicing = 16
-        Viewer = 17
+        Servicing = Maintenance
+        Viewer = None
         ' Names the 005 (Caliber) files use.
         ArchitecturalRequests = Architectural
         Delinquencies = Delinquency

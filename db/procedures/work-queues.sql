@@ -1971,7 +1971,7 @@ LANGUAGE sql STABLE AS $$ SELECT * FROM TemplateRow t WHERE t.TemplateID = $1 $$
 -- ===== Violations (frmDXViolationViewer) =====
 
 -- The violations as the viewer lists them: the home and its current owner, the knowledge-base category and item, the
--- inspector, the latest action (its date, author and the letter template waiting to print when not printed), the next
+-- inspector, the latest action (its ID, date, author and the letter template waiting to print when not printed), the next
 -- action date (the latest action's manual date unless empty, else its date plus its stage's follow-up days), the next hearing, the
 -- item's fine, the notes, and the status text (Past Due: open and the next action date gone by).
 DROP VIEW IF EXISTS ViolationViewerRow CASCADE;
@@ -1999,7 +1999,8 @@ CREATE VIEW ViolationViewerRow AS
       i.FineAmount AS NextFineAmount,
       (SELECT n.Note::text FROM Notes n WHERE n.RefType = 5 AND n.RefID = v.ViolationID AND NOT n.IsDeleted ORDER BY n.NoteDate DESC, n.NoteID DESC LIMIT 1) AS MostRecentNote,
       (SELECT string_agg(n.Note::text, E'\n' ORDER BY n.NoteDate, n.NoteID) FROM Notes n WHERE n.RefType = 5 AND n.RefID = v.ViolationID AND NOT n.IsDeleted) AS AllNotes,
-      c.InActive AS ClientInactive, c.DivisionID, v.IsDeleted
+      c.InActive AS ClientInactive, c.DivisionID, v.IsDeleted,
+      la.VActionID AS ViolationActionID, CASE WHEN la.Printed THEN NULL ELSE la.TemplateID END AS TemplateID, ua.ViolationLetterHold
     FROM Violations v
       LEFT JOIN Clients c ON c.ClientID = v.ClientID LEFT JOIN Groups g ON g.GroupID = v.GroupID LEFT JOIN Units u ON u.UnitID = v.UnitID
       LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = v.UnitAccountID LEFT JOIN KBCategories k ON k.KBCatID = v.KBCatID
@@ -2108,8 +2109,8 @@ LANGUAGE sql STABLE AS $$
 $$;
 
 -- The work orders as the maintenance viewer lists them (RefType 3: a home, 4: a common area): the place, the home's owner, the
--- knowledge-base category and item, inspector, vendor and assignee, the latest action (its date and the letter template
--- waiting to print when not printed), the next action date (the latest action's deadline, else the work order's; the
+-- knowledge-base category and item, inspector, vendor and assignee, the latest action (its ID, date and the letter template
+-- waiting to print when not printed), the fields the work order is built from (MaintenanceProblem(dr), bulk print), the next action date (the latest action's deadline, else the work order's; the
 -- program's empty date, before 1901, is none), notes,
 -- whether it is invoiced, and the status text (Past Due: open and the deadline gone by).
 DROP VIEW IF EXISTS ProblemViewerRow CASCADE;
@@ -2135,7 +2136,9 @@ CREATE VIEW ProblemViewerRow AS
       (SELECT n.Note::text FROM Notes n WHERE n.RefType = 6 AND n.RefID = p.ProblemID AND NOT n.IsDeleted ORDER BY n.NoteDate DESC, n.NoteID DESC LIMIT 1) AS MostRecentNote,
       (SELECT string_agg(n.Note::text, E'\n' ORDER BY n.NoteDate, n.NoteID) FROM Notes n WHERE n.RefType = 6 AND n.RefID = p.ProblemID AND NOT n.IsDeleted) AS AllNotes,
       iv.Invoiced, c.InActive AS ClientInactive, c.DivisionID, p.IsDeleted,
-      (SELECT max(x.ActionDate) FROM ProblemActions x WHERE x.ProblemID = p.ProblemID AND NOT x.IsDeleted AND x.ActionType = 1) AS ClosedDate
+      (SELECT max(x.ActionDate) FROM ProblemActions x WHERE x.ProblemID = p.ProblemID AND NOT x.IsDeleted AND x.ActionType = 1) AS ClosedDate,
+      la.PActionID AS ProblemActionID, CASE WHEN la.Printed THEN NULL ELSE coalesce(la.TemplateID, p.PrintTemplateID) END AS TemplateID,
+      p.PrintTemplateID, p.Source, p.LocX, p.LocY, p.Latitude, p.Longitude
     FROM MaintenanceProblems p
       LEFT JOIN Clients c ON c.ClientID = p.ClientID LEFT JOIN Groups g ON g.GroupID = p.GroupID
       LEFT JOIN Units u ON p.RefType = 3 AND u.UnitID = p.RefID LEFT JOIN CommonAreas ca ON p.RefType = 4 AND ca.CommonAreaID = p.RefID
@@ -2574,3 +2577,20 @@ CREATE OR REPLACE FUNCTION GetMailMatrixSettingsForID(p_RefID integer, p_ObjectT
     LEFT JOIN LoadMailingMatrixItems($1, CASE $2 WHEN 25 THEN 1 WHEN 14 THEN 2 ELSE 0 END) m ON lower(m.Correspondence) = lower(d.Correspondence)
   WHERE coalesce(d.TemplateID, 0) > 0 AND coalesce(d.UserType, 0) = CASE $2 WHEN 25 THEN 1 WHEN 14 THEN 2 ELSE 0 END
 $$;
+
+-- frmDXViolationViewer / frmDXMaintenanceViewer (Run Bulk Print): "[GetViolationBatchPrintOverrides]" -> two cursors, as
+-- frmSendLetter2 reads its own pair of settings: the setting OverrideViolationBulkPrint (1 hides the batch option; the
+-- maintenance viewer reads it as SettingsValues, the violation viewer as SettingsValue), then ViolationBulkPrintBatchMax
+-- (the most letters in one batch document). A setting not made gives no row, and the viewers keep their defaults.
+CREATE OR REPLACE FUNCTION GetViolationBatchPrintOverrides()
+RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+BEGIN
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'getviolationbatchprintoverrides_override') THEN EXECUTE 'CLOSE getviolationbatchprintoverrides_override'; END IF;
+  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'getviolationbatchprintoverrides_max') THEN EXECUTE 'CLOSE getviolationbatchprintoverrides_max'; END IF;
+  EXECUTE 'DECLARE getviolationbatchprintoverrides_override CURSOR WITH HOLD FOR
+    SELECT s.SettingValue AS SettingsValue, s.SettingValue AS SettingsValues FROM Settings s WHERE s.SettingName = ''OverrideViolationBulkPrint''';
+  EXECUTE 'DECLARE getviolationbatchprintoverrides_max CURSOR WITH HOLD FOR
+    SELECT s.SettingValue AS SettingsValue FROM Settings s WHERE s.SettingName = ''ViolationBulkPrintBatchMax'' AND coalesce(s.SettingValue, '''') <> ''''';
+  RETURN NEXT 'getviolationbatchprintoverrides_override';
+  RETURN NEXT 'getviolationbatchprintoverrides_max';
+END $$;

@@ -529,7 +529,7 @@ namespace DevExpress.XtraBars
             t.Alignment = Alignment == BarItemLinkAlignment.Right ? ToolStripItemAlignment.Right : ToolStripItemAlignment.Left;
             if (link.Separator != null) link.Separator.Visible = t.Visible;
         }
-        /// <summary>Raises ItemPress and ItemClick (also on the manager) as a click on the link does.</summary>
+        /// <summary>Raises ItemPress and ItemClick (also on the manager) as a click on the link does; ItemClick's sender is the manager.</summary>
         public virtual void PerformClick() => PerformClick(Links.FirstOrDefault());
         internal virtual void PerformClick(BarItemLink link)
         {
@@ -539,8 +539,8 @@ namespace DevExpress.XtraBars
             if (manager != null) manager.PressedLink = link;
             ItemPress?.Invoke(this, e);
             OnClick(e);
-            ItemClick?.Invoke(this, e);
-            (Manager ?? link?.Bar?.Manager)?.RaiseItemClick(e);
+            ItemClick?.Invoke((object)manager ?? this, e);
+            manager?.RaiseItemClick(e);
         }
         protected virtual void OnClick(ItemClickEventArgs e) { }
     }

@@ -17,6 +17,14 @@ Public Class Issue31ProcTests
         SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
     End Sub
 
+    Private Shared Function Field(Of T)(target As Object, name As String) As T
+        Dim f As FieldInfo = Nothing, ty As Type = target.GetType()
+        Do While f Is Nothing AndAlso ty IsNot Nothing
+            f = ty.GetField(name, Any Or BindingFlags.DeclaredOnly) : ty = ty.BaseType
+        Loop
+        Return CType(If(f IsNot Nothing, f.GetValue(target), target.GetType().GetProperty(name, Any).GetValue(target)), T)
+    End Function
+
     ' Search toolbox, Group (the tenth search of its list): the results window lists each home of the
     ' groups whose name holds the text, with its association, group, owner and account.
     <Fact>
@@ -29,6 +37,40 @@ Public Class Issue31ProcTests
                         Dim grid = CType(f.Controls.Find("dgMain", True).Single(), DataGridView)
                         Dim shown = grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(2).Value & " " & r.Cells(3).Value & " " & r.Cells(6).Value).OrderBy(Function(t) t).ToArray()
                         Assert.Equal({"Willow Creek Homes Ana Silva WCH-0002", "Willow Creek Homes James Carter WCH-0001", "Willow Creek Homes Tom Baker WCH-0003"}, shown)
+                    End Using
+                End Sub)
+    End Sub
+
+    ' Maintenance viewer, Run Bulk Print on a work order whose notice waits to print: the batch print overrides the
+    ' company set (the batch option off, at most 12 letters a batch) reach the viewer and its Bulk Print Options.
+    <Fact>
+    Public Sub MaintenanceBulkPrint_TakesTheBatchPrintOverrides()
+        Dim er As String = "", showBatch As Boolean = True
+        Assert.True(mDB.Data.ExecuteSQL("INSERT INTO Settings (SettingName, SettingValue) VALUES ('OverrideViolationBulkPrint', '1'), ('ViolationBulkPrintBatchMax', '12');" &
+            "INSERT INTO ProblemActions (ProblemID, Action, ActionType, TemplateID, TemplateName, ActionDate, Author, Printed) SELECT p.ProblemID, 'Notice', 0, t.TemplateID, t.Name, LOCALTIMESTAMP, 'Maria Lopez', false " &
+            "FROM MaintenanceProblems p, Templates t WHERE p.WorkOrderNumber = 'WO-1001' AND t.Name = 'Welcome Letter'", er), er)
+        Caliber.Globals.gUserSettingsPath = IO.Path.GetTempPath()
+        Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+        Sta.Run(Sub()
+                    Caliber.Globals.fMain = New Caliber.frmMain()
+                    Using tv As New Caliber.frmDXMainTreeView(), host As New Form(), closer As New Timer With {.Interval = 300, .Enabled = True},
+                          v As New Caliber.frmDXMaintenanceViewer()
+                        AddHandler closer.Tick, Sub()
+                                                    Array.ForEach(Application.OpenForms.OfType(Of Common_Objects.frmStatus)().Where(Function(d) d.Visible).ToArray(), Sub(d) d.Close())
+                                                    For Each d In Application.OpenForms.OfType(Of Caliber.frmBulkPrintFilter)().ToArray()
+                                                        showBatch = Field(Of Boolean)(d, "bShowPrintBatch") : d.Close()
+                                                    Next
+                                                End Sub
+                        tv.uAdmin = New Caliber.ucAdmin() With {.fTV = tv}
+                        GetType(Caliber.frmMain).GetProperty("mAdmin", Any).SetValue(Caliber.Globals.fMain, tv.uAdmin)
+                        host.Controls.Add(v)
+                        host.Show()
+                        GetType(Caliber.frmDXMaintenanceViewer).GetMethod("tsbReload_Click", Any).Invoke(v, {Nothing, EventArgs.Empty})
+                        Dim gv = Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(v, "gvMain")
+                        Enumerable.Range(0, gv.RowCount).Select(Function(i) gv.GetDataRow(i)).Single(Function(r) CStr(r("WorkOrderNumber")) = "WO-1001")("colPrint") = True
+                        GetType(Caliber.frmDXMaintenanceViewer).GetMethod("tsbRunBulkPrint_Click", Any).Invoke(v, {Nothing, EventArgs.Empty})
+                        Assert.False(showBatch)
+                        Assert.Equal(12, Field(Of Integer)(v, "mMaxPrintJobItemCount"))
                     End Using
                 End Sub)
     End Sub
