@@ -4445,9 +4445,9 @@ Public Class Enums
         UPEACHF
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
         UsePriorAccountNumbers = AutoBankInt_Lockbox_UsePriorAccountNumbers
-        HasCheckedPostingDate = 161
-        PostingDescription = 162
-        SpecifyPostingDate = 163
+        HasCheckedPostingDate = AutoBankInt_Lockbox_UseCustomDefinition
+        PostingDescription = AutoBankInt_Lockbox_CustomDefinitionText
+        SpecifyPostingDate = AutoBankInt_Lockbox_UseTodayAsPostingDate
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         BankLink_ELMENIA = 164
         BankLink_ELMENIA_signon_password = 165

@@ -1924,3 +1924,16 @@ BEGIN
                                      COALESCE(r.refid, 0), r.userid);
   END LOOP;
 END $$;
+
+-- ucAdmin (Alerts toolbox, an auto-lockbox record matched by hand and posted again): "EXEC GetSchedulerParamValuesForABI <BankID>"
+-- -> the settings (ParamType, ParamValue) of the automated banking integration task (TaskType 15) that runs for the bank
+-- (its AutoBankInt_Bank setting, 92): prior account numbers, today as the posting date, the custom description and its text.
+CREATE OR REPLACE FUNCTION GetSchedulerParamValuesForABI(BankID integer)
+RETURNS TABLE (ParamType integer, ParamValue text)
+LANGUAGE sql STABLE AS $$
+  SELECT p.ParamType, p.ParamValue
+  FROM ScheduleItems i JOIN ScheduleItemParams p ON p.ParentID = i.ItemID AND p.TaskTypeID = 15 AND NOT p.IsDeleted
+  WHERE i.TaskType = 15 AND NOT i.IsDeleted
+    AND EXISTS (SELECT 1 FROM ScheduleItemParams b WHERE b.ParentID = i.ItemID AND b.ParamType = 92 AND NOT b.IsDeleted AND b.ParamValue = $1::text)
+  ORDER BY i.ItemID, p.ID
+$$;

@@ -74,4 +74,29 @@ Public Class Issue31ProcTests
                     End Using
                 End Sub)
     End Sub
+
+    ' Alerts toolbox, an auto-lockbox payment matched by hand and posted again: the bank's automated banking integration
+    ' settings (today as the posting date, the custom description) are the ones the repost posts it with.
+    <Fact>
+    Public Sub LockboxRepost_PostsWithTheBanksIntegrationSettings()
+        Dim er As String = "", ds As New DataSet
+        Assert.True(mDB.Data.ExecuteSQL("INSERT INTO ScheduleItems (ItemName, TaskType, IntervalType, Interval, ProcessThisTask) VALUES ('Bank integration', 15, 0, 1, true);" &
+            "INSERT INTO ScheduleItemParams (TaskTypeID, ParamType, ParamValue, ParentID) SELECT 15, x.p, x.v, i.ItemID FROM ScheduleItems i, " &
+            "(VALUES (92, '1'), (83, 'True'), (84, 'True'), (85, 'True'), (86, 'Lockbox repost')) x (p, v) WHERE i.TaskType = 15;" &
+            "INSERT INTO BankBatches (BankID, BatchDate, Source) VALUES (1, LOCALTIMESTAMP, 'Bank');" &
+            "INSERT INTO LockboxRecords (BankBatchID, ParentID, ItemAmount, PostingDate, RefNumber, Matched, Posted, DoNotProcess, Source, ExtraData, ExternalID, BankDataType, BankDataSource, BankAccountNumber) " &
+            "SELECT max(BankBatchID), 7001, 250, '2026-11-02', '7731', false, false, false, 1, 'Association ID=0412|Account Number=WCH-0001', 9001, 1, 'Bank', 4400990001 FROM BankBatches", er), er)
+        Assert.True(mDB.Data.SelectFill("SELECT lr.*, bb.BankID FROM LockboxRecords lr INNER JOIN BankBatches bb ON lr.BankBatchID = bb.BankBatchID WHERE lr.ParentID = 7001", "LR", ds, er), er)
+        Dim lr As New Common_Objects.LockboxRecord(ds.Tables("LR").Rows(0)) With {.UnitAccountNumber = "WCH-0001", .UnitAccountID = 1, .ClientID = 1, .Matched = True}
+        Sta.Run(Sub()
+                    Using closer As New Timer With {.Interval = 300, .Enabled = True}, u As New Caliber.ucAdmin()
+                        AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
+                        GetType(Caliber.ucAdmin).GetMethod("AttemptToPostThisRecord", Any).Invoke(u, {1, lr})
+                    End Using
+                End Sub)
+        ds = New DataSet
+        Assert.True(mDB.Data.SelectFill("SELECT Description, PostingDate FROM ARTransactions WHERE RefNumber = '7731'", "AR", ds, er), er)
+        Assert.Equal("Lockbox repost", CStr(ds.Tables("AR").Rows.Cast(Of DataRow)().Single()("Description")))
+        Assert.Equal(Today, CDate(ds.Tables("AR").Rows(0)("PostingDate")).Date)
+    End Sub
 End Class
