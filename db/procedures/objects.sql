@@ -1554,8 +1554,9 @@ LANGUAGE sql STABLE AS $$
   FROM ACHPaymentPlans p WHERE p.ACHDefinitionID = $1 AND NOT p.IsDeleted ORDER BY p.ACHPaymentPlanID
 $$;
 
--- frmMatchOwner: "EXEC LoadAdvSearchData_Contacts <ClientID>, 1, <UserID>" -> the association's
--- contacts with their accounts and homes, for the search grid.
+-- frmMatchOwner: "EXEC LoadAdvSearchData_Contacts <ClientID>, 1, <UserID>" -> the association's (ClientID 0, as Advanced
+-- Search's global mode and a lockbox record of no known association send it: every association's) contacts with their
+-- accounts and homes, for the search grid.
 CREATE OR REPLACE FUNCTION LoadAdvSearchData_Contacts(p_ClientID integer, p_Mode integer, p_UserID integer) RETURNS TABLE (
   ContactID integer, DisplayName varchar, UnitAccountID integer, AccountNumber varchar, UnitID integer, UnitNumber varchar,
   Address1 varchar, City varchar, State varchar, ZipCode varchar, IsPrimary boolean, IsCurrent boolean, ClientID integer)
@@ -1564,7 +1565,7 @@ LANGUAGE sql STABLE AS $$
          u.Address1::varchar, u.City::varchar, u.State::varchar, u.ZipCode::varchar, l.IsPrimary, ua.IsCurrent, ua.ClientID
   FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID JOIN UnitAccounts ua ON ua.UnitAccountID = l.UnitAccountID
   LEFT JOIN Units u ON u.UnitID = ua.UnitID
-  WHERE ua.ClientID = $1 AND NOT ua.IsDeleted AND NOT ct.IsDeleted ORDER BY ct.DisplayName
+  WHERE ($1 = 0 OR ua.ClientID = $1) AND NOT ua.IsDeleted AND NOT ct.IsDeleted ORDER BY ct.DisplayName
 $$;
 
 -- frmVendorCredits, frmInvoiceEntry: "LoadAllAssignedClients" (@UserID[, ClientID]) -> the clients the

@@ -75,28 +75,37 @@ Public Class Issue31ProcTests
                 End Sub)
     End Sub
 
-    ' Alerts toolbox, an auto-lockbox payment matched by hand and posted again: the bank's automated banking integration
-    ' settings (today as the posting date, the custom description) are the ones the repost posts it with.
+    ' Alerts toolbox, an auto-lockbox payment of no known association opened from its alert, matched by hand to James
+    ' Carter's account and posted again: the bank's automated banking integration settings (today as the posting date,
+    ' the custom description) are the ones the repost posts it with.
     <Fact>
     Public Sub LockboxRepost_PostsWithTheBanksIntegrationSettings()
-        Dim er As String = "", ds As New DataSet
+        Dim er As String = "", ds As New DataSet, recordID As Integer
         Assert.True(mDB.Data.ExecuteSQL("INSERT INTO ScheduleItems (ItemName, TaskType, IntervalType, Interval, ProcessThisTask) VALUES ('Bank integration', 15, 0, 1, true);" &
             "INSERT INTO ScheduleItemParams (TaskTypeID, ParamType, ParamValue, ParentID) SELECT 15, x.p, x.v, i.ItemID FROM ScheduleItems i, " &
             "(VALUES (92, '1'), (83, 'True'), (84, 'True'), (85, 'True'), (86, 'Lockbox repost')) x (p, v) WHERE i.TaskType = 15;" &
             "INSERT INTO BankBatches (BankID, BatchDate, Source) VALUES (1, LOCALTIMESTAMP, 'Bank');" &
             "INSERT INTO LockboxRecords (BankBatchID, ParentID, ItemAmount, PostingDate, RefNumber, Matched, Posted, DoNotProcess, Source, ExtraData, ExternalID, BankDataType, BankDataSource, BankAccountNumber) " &
-            "SELECT max(BankBatchID), 7001, 250, '2026-11-02', '7731', false, false, false, 1, 'Association ID=0412|Account Number=WCH-0001', 9001, 1, 'Bank', 4400990001 FROM BankBatches", er), er)
-        Assert.True(mDB.Data.SelectFill("SELECT lr.*, bb.BankID FROM LockboxRecords lr INNER JOIN BankBatches bb ON lr.BankBatchID = bb.BankBatchID WHERE lr.ParentID = 7001", "LR", ds, er), er)
-        Dim lr As New Common_Objects.LockboxRecord(ds.Tables("LR").Rows(0)) With {.UnitAccountNumber = "WCH-0001", .UnitAccountID = 1, .ClientID = 1, .Matched = True}
+            "SELECT max(BankBatchID), 7001, 250, '2026-11-02', '7731', false, false, false, 10, 'Association ID=0412|Account Number=', 9001, 1, 'Bank', 4400990001 FROM BankBatches", er), er)
+        Assert.True(mDB.Data.SelectScalarInteger("SELECT RecordID FROM LockboxRecords WHERE ParentID = 7001", recordID, er), er)
         Sta.Run(Sub()
                     Using closer As New Timer With {.Interval = 300, .Enabled = True}, u As New Caliber.ucAdmin()
-                        AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
-                        GetType(Caliber.ucAdmin).GetMethod("AttemptToPostThisRecord", Any).Invoke(u, {1, lr})
+                        AddHandler closer.Tick, Sub()
+                                                    For Each m In Application.OpenForms.OfType(Of Common_Objects.frmMatchOwner)().ToArray()
+                                                        Dim gv = Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(m, "gvMain")
+                                                        Dim carter = Enumerable.Range(0, gv.RowCount).Where(Function(i) CStr(gv.GetDataRow(i)("AccountNumber")) = "WCH-0001").DefaultIfEmpty(-1).First()
+                                                        If carter < 0 Then m.Close() : Continue For
+                                                        gv.SelectRow(carter)
+                                                        GetType(Common_Objects.frmMatchOwner).GetMethod("btnMatch_Click", Any).Invoke(m, {Nothing, EventArgs.Empty})
+                                                    Next
+                                                    Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso TypeOf f IsNot Common_Objects.frmMatchOwner).ToList().ForEach(Sub(f) f.Close())
+                                                End Sub
+                        GetType(Caliber.ucAdmin).GetMethod("fAlerts_AutoLockboxMismatch", Any).Invoke(u, {recordID})
                     End Using
                 End Sub)
-        ds = New DataSet
-        Assert.True(mDB.Data.SelectFill("SELECT Description, PostingDate FROM ARTransactions WHERE RefNumber = '7731'", "AR", ds, er), er)
-        Assert.Equal("Lockbox repost", CStr(ds.Tables("AR").Rows.Cast(Of DataRow)().Single()("Description")))
-        Assert.Equal(Today, CDate(ds.Tables("AR").Rows(0)("PostingDate")).Date)
+        Assert.True(mDB.Data.SelectFill("SELECT a.Description, a.PostingDate, ua.AccountNumber FROM ARTransactions a JOIN UnitAccounts ua ON ua.UnitAccountID = a.UnitAccountID WHERE a.RefNumber = '7731'", "AR", ds, er), er)
+        Dim posted As DataRow = ds.Tables("AR").Rows.Cast(Of DataRow)().Single()
+        Assert.Equal({"Lockbox repost", "WCH-0001"}, {CStr(posted("Description")), CStr(posted("AccountNumber"))})
+        Assert.Equal(Today, CDate(posted("PostingDate")).Date)
     End Sub
 End Class
