@@ -108,4 +108,46 @@ Public Class Issue31ProcTests
         Assert.Equal({"Lockbox repost", "WCH-0001"}, {CStr(posted("Description")), CStr(posted("AccountNumber"))})
         Assert.Equal(Today, CDate(posted("PostingDate")).Date)
     End Sub
+
+    ' Violation viewer in bulk print mode, Run Bulk Print on two violations whose courtesy letter waits: the options
+    ' dialog takes the batch print overrides, and its Continue keeps the options the viewer prints with.
+    <Fact>
+    Public Sub ViolationBulkPrint_TakesTheOverridesAndKeepsTheOptions()
+        Dim er As String = "", showBatch As Boolean = True
+        Assert.True(mDB.Data.ExecuteSQL("INSERT INTO Settings (SettingName, SettingValue) VALUES ('OverrideViolationBulkPrint', '1'), ('ViolationBulkPrintBatchMax', '12');" &
+            "UPDATE Violations SET Status = 0 WHERE ViolationNumber = 'V-2002';" &
+            "INSERT INTO ViolationActions (ViolationID, ActionType, Action, TemplateID, TemplateName, ActionDate, Author, Printed) SELECT v.ViolationID, 0, 'Courtesy letter', t.TemplateID, t.Name, LOCALTIMESTAMP, 'Maria Lopez', false " &
+            "FROM Violations v, Templates t WHERE v.ViolationNumber IN ('V-2001', 'V-2002') AND t.Name = 'Fence Violation Notice'", er), er)
+        Caliber.Globals.gUserSettingsPath = IO.Path.Combine(IO.Path.GetTempPath(), "issue31-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
+        IO.Directory.CreateDirectory(Caliber.Globals.gUserSettingsPath)
+        Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+        Sta.Run(Sub()
+                    Caliber.Globals.fMain = New Caliber.frmMain()
+                    Using tv As New Caliber.frmDXMainTreeView(), host As New Form(), closer As New Timer With {.Interval = 300, .Enabled = True},
+                          v As New Caliber.frmDXViolationViewer()
+                        AddHandler closer.Tick, Sub()
+                                                    For Each d In Application.OpenForms.OfType(Of Caliber.frmBulkPrintFilter)().ToArray()
+                                                        showBatch = Field(Of Boolean)(d, "bShowPrintBatch")
+                                                        GetType(Caliber.frmBulkPrintFilter).GetMethod("btnContinue_Click", Any).Invoke(d, {Nothing, EventArgs.Empty})
+                                                    Next
+                                                    Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal OrElse TypeOf f Is Common_Objects.frmStatus).ToList().ForEach(Sub(f) f.Close())
+                                                End Sub
+                        tv.uAdmin = New Caliber.ucAdmin() With {.fTV = tv}
+                        GetType(Caliber.frmMain).GetProperty("mAdmin", Any).SetValue(Caliber.Globals.fMain, tv.uAdmin)
+                        host.Controls.Add(v)
+                        host.Show()
+                        Field(Of DevExpress.XtraBars.BarItem)(v, "tsbReload").PerformClick()
+                        Field(Of DevExpress.XtraBars.BarItem)(v, "tsbBulkPrint").PerformClick()
+                        Assert.True(v.vs.BulkPrintMode)
+                        Dim gv = Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(v, "gvMain")
+                        For Each r In Enumerable.Range(0, gv.RowCount).Select(Function(i) gv.GetDataRow(i)).Where(Function(x) {"V-2001", "V-2002"}.Contains(CStr(x("ViolationNumber"))))
+                            r("colPrint") = True
+                        Next
+                        Field(Of DevExpress.XtraBars.BarItem)(v, "tsbRunBulkPrint").PerformClick()
+                        Assert.False(showBatch)
+                        Assert.Equal(12, Field(Of Integer)(v, "mMaxPrintJobItemCount"))
+                        Assert.True(IO.File.Exists(Caliber.Globals.gUserSettingsPath & "vBulkSet.bin"))
+                    End Using
+                End Sub)
+    End Sub
 End Class
