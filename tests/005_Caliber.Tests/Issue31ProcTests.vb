@@ -1,0 +1,153 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+' Issue 31's jobs whose data host procedures were missing, and the Search toolbox's Group search,
+' through the program's own forms and loaders on the sample book, from the point behind the edition check.
+Public Class Issue31ProcTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Caliber.Globals.DT = db.Data
+        Common_Objects.Globals.DT = db.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+    End Sub
+
+    Private Shared Function Field(Of T)(target As Object, name As String) As T
+        Dim f As FieldInfo = Nothing, ty As Type = target.GetType()
+        Do While f Is Nothing AndAlso ty IsNot Nothing
+            f = ty.GetField(name, Any Or BindingFlags.DeclaredOnly) : ty = ty.BaseType
+        Loop
+        Return CType(If(f IsNot Nothing, f.GetValue(target), target.GetType().GetProperty(name, Any).GetValue(target)), T)
+    End Function
+
+    ' Search toolbox, Group (the tenth search of its list): the results window lists each home of the
+    ' groups whose name holds the text, with its association, group, owner and account.
+    <Fact>
+    Public Sub AGroupSearch_ListsTheHomesOfTheGroupsFound()
+        Dim er As String = "", ds As New DataSet
+        Assert.True(mDB.Data.SelectFill("EXEC Search 9, 1, 0, 0, 'Willow', 1", "Results", ds, er), er)
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmSearchResults()
+                        f.LoadForm(AlmeVo.Enums.SearchTypes.Group, New ArrayList(ds.Tables("Results").Rows.Cast(Of DataRow)().ToList()), "Search:  Group - 'Willow'", "Group")
+                        Dim grid = CType(f.Controls.Find("dgMain", True).Single(), DataGridView)
+                        Dim shown = grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(2).Value & " " & r.Cells(3).Value & " " & r.Cells(6).Value).OrderBy(Function(t) t).ToArray()
+                        Assert.Equal({"Willow Creek Homes Ana Silva WCH-0002", "Willow Creek Homes James Carter WCH-0001", "Willow Creek Homes Tom Baker WCH-0003"}, shown)
+                    End Using
+                End Sub)
+    End Sub
+
+    ' Maintenance viewer, Run Bulk Print on a work order whose notice waits to print: the batch print overrides the
+    ' company set (the batch option off, at most 12 letters a batch) reach the viewer and its Bulk Print Options.
+    <Fact>
+    Public Sub MaintenanceBulkPrint_TakesTheBatchPrintOverrides()
+        Dim er As String = "", showBatch As Boolean = True
+        Assert.True(mDB.Data.ExecuteSQL("INSERT INTO Settings (SettingName, SettingValue) VALUES ('OverrideViolationBulkPrint', '1'), ('ViolationBulkPrintBatchMax', '12');" &
+            "INSERT INTO ProblemActions (ProblemID, Action, ActionType, TemplateID, TemplateName, ActionDate, Author, Printed) SELECT p.ProblemID, 'Notice', 0, t.TemplateID, t.Name, LOCALTIMESTAMP, 'Maria Lopez', false " &
+            "FROM MaintenanceProblems p, Templates t WHERE p.WorkOrderNumber = 'WO-1001' AND t.Name = 'Welcome Letter'", er), er)
+        Caliber.Globals.gUserSettingsPath = IO.Path.GetTempPath()
+        Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+        Sta.Run(Sub()
+                    Caliber.Globals.fMain = New Caliber.frmMain()
+                    Using tv As New Caliber.frmDXMainTreeView(), host As New Form(), closer As New Timer With {.Interval = 300, .Enabled = True},
+                          v As New Caliber.frmDXMaintenanceViewer()
+                        AddHandler closer.Tick, Sub()
+                                                    Array.ForEach(Application.OpenForms.OfType(Of Common_Objects.frmStatus)().Where(Function(d) d.Visible).ToArray(), Sub(d) d.Close())
+                                                    For Each d In Application.OpenForms.OfType(Of Caliber.frmBulkPrintFilter)().ToArray()
+                                                        showBatch = Field(Of Boolean)(d, "bShowPrintBatch") : d.Close()
+                                                    Next
+                                                End Sub
+                        tv.uAdmin = New Caliber.ucAdmin() With {.fTV = tv}
+                        GetType(Caliber.frmMain).GetProperty("mAdmin", Any).SetValue(Caliber.Globals.fMain, tv.uAdmin)
+                        host.Controls.Add(v)
+                        host.Show()
+                        GetType(Caliber.frmDXMaintenanceViewer).GetMethod("tsbReload_Click", Any).Invoke(v, {Nothing, EventArgs.Empty})
+                        Dim gv = Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(v, "gvMain")
+                        Enumerable.Range(0, gv.RowCount).Select(Function(i) gv.GetDataRow(i)).Single(Function(r) CStr(r("WorkOrderNumber")) = "WO-1001")("colPrint") = True
+                        GetType(Caliber.frmDXMaintenanceViewer).GetMethod("tsbRunBulkPrint_Click", Any).Invoke(v, {Nothing, EventArgs.Empty})
+                        Assert.False(showBatch)
+                        Assert.Equal(12, Field(Of Integer)(v, "mMaxPrintJobItemCount"))
+                    End Using
+                End Sub)
+    End Sub
+
+    ' Alerts toolbox, an auto-lockbox payment of no known association opened from its alert, matched by hand to James
+    ' Carter's account and posted again: the bank's automated banking integration settings (today as the posting date,
+    ' the custom description) are the ones the repost posts it with.
+    <Fact>
+    Public Sub LockboxRepost_PostsWithTheBanksIntegrationSettings()
+        Dim er As String = "", ds As New DataSet, recordID As Integer
+        Assert.True(mDB.Data.ExecuteSQL("INSERT INTO ScheduleItems (ItemName, TaskType, IntervalType, Interval, ProcessThisTask) VALUES ('Bank integration', 15, 0, 1, true);" &
+            "INSERT INTO ScheduleItemParams (TaskTypeID, ParamType, ParamValue, ParentID) SELECT 15, x.p, x.v, i.ItemID FROM ScheduleItems i, " &
+            "(VALUES (92, '1'), (83, 'True'), (84, 'True'), (85, 'True'), (86, 'Lockbox repost')) x (p, v) WHERE i.TaskType = 15;" &
+            "INSERT INTO BankBatches (BankID, BatchDate, Source) VALUES (1, LOCALTIMESTAMP, 'Bank');" &
+            "INSERT INTO LockboxRecords (BankBatchID, ParentID, ItemAmount, PostingDate, RefNumber, Matched, Posted, DoNotProcess, Source, ExtraData, ExternalID, BankDataType, BankDataSource, BankAccountNumber) " &
+            "SELECT max(BankBatchID), 7001, 250, '2026-11-02', '7731', false, false, false, 10, 'Association ID=0412|Account Number=', 9001, 1, 'Bank', 4400990001 FROM BankBatches", er), er)
+        Assert.True(mDB.Data.SelectScalarInteger("SELECT RecordID FROM LockboxRecords WHERE ParentID = 7001", recordID, er), er)
+        Sta.Run(Sub()
+                    Using closer As New Timer With {.Interval = 300, .Enabled = True}, u As New Caliber.ucAdmin()
+                        AddHandler closer.Tick, Sub()
+                                                    For Each m In Application.OpenForms.OfType(Of Common_Objects.frmMatchOwner)().ToArray()
+                                                        Dim gv = Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(m, "gvMain")
+                                                        Dim carter = Enumerable.Range(0, gv.RowCount).Where(Function(i) CStr(gv.GetDataRow(i)("AccountNumber")) = "WCH-0001").DefaultIfEmpty(-1).First()
+                                                        If carter < 0 Then m.Close() : Continue For
+                                                        gv.SelectRow(carter)
+                                                        GetType(Common_Objects.frmMatchOwner).GetMethod("btnMatch_Click", Any).Invoke(m, {Nothing, EventArgs.Empty})
+                                                    Next
+                                                    Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso TypeOf f IsNot Common_Objects.frmMatchOwner).ToList().ForEach(Sub(f) f.Close())
+                                                End Sub
+                        GetType(Caliber.ucAdmin).GetMethod("fAlerts_AutoLockboxMismatch", Any).Invoke(u, {recordID})
+                    End Using
+                End Sub)
+        Assert.True(mDB.Data.SelectFill("SELECT a.Description, a.PostingDate, ua.AccountNumber FROM ARTransactions a JOIN UnitAccounts ua ON ua.UnitAccountID = a.UnitAccountID WHERE a.RefNumber = '7731'", "AR", ds, er), er)
+        Dim posted As DataRow = ds.Tables("AR").Rows.Cast(Of DataRow)().Single()
+        Assert.Equal({"Lockbox repost", "WCH-0001"}, {CStr(posted("Description")), CStr(posted("AccountNumber"))})
+        Assert.Equal(Today, CDate(posted("PostingDate")).Date)
+    End Sub
+
+    ' Violation viewer in bulk print mode, Run Bulk Print on two violations whose courtesy letter waits: the options
+    ' dialog takes the batch print overrides, and its Continue keeps the options the viewer prints with.
+    <Fact>
+    Public Sub ViolationBulkPrint_TakesTheOverridesAndKeepsTheOptions()
+        Dim er As String = "", showBatch As Boolean = True
+        Assert.True(mDB.Data.ExecuteSQL("INSERT INTO Settings (SettingName, SettingValue) VALUES ('OverrideViolationBulkPrint', '1'), ('ViolationBulkPrintBatchMax', '12');" &
+            "UPDATE Violations SET Status = 0 WHERE ViolationNumber = 'V-2002';" &
+            "INSERT INTO ViolationActions (ViolationID, ActionType, Action, TemplateID, TemplateName, ActionDate, Author, Printed) SELECT v.ViolationID, 0, 'Courtesy letter', t.TemplateID, t.Name, LOCALTIMESTAMP, 'Maria Lopez', false " &
+            "FROM Violations v, Templates t WHERE v.ViolationNumber IN ('V-2001', 'V-2002') AND t.Name = 'Fence Violation Notice'", er), er)
+        Caliber.Globals.gUserSettingsPath = IO.Path.Combine(IO.Path.GetTempPath(), "issue31-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
+        IO.Directory.CreateDirectory(Caliber.Globals.gUserSettingsPath)
+        Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+        Sta.Run(Sub()
+                    Caliber.Globals.fMain = New Caliber.frmMain()
+                    Using tv As New Caliber.frmDXMainTreeView(), host As New Form(), closer As New Timer With {.Interval = 300, .Enabled = True},
+                          v As New Caliber.frmDXViolationViewer()
+                        AddHandler closer.Tick, Sub()
+                                                    For Each d In Application.OpenForms.OfType(Of Caliber.frmBulkPrintFilter)().ToArray()
+                                                        showBatch = Field(Of Boolean)(d, "bShowPrintBatch")
+                                                        GetType(Caliber.frmBulkPrintFilter).GetMethod("btnContinue_Click", Any).Invoke(d, {Nothing, EventArgs.Empty})
+                                                    Next
+                                                    Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal OrElse TypeOf f Is Common_Objects.frmStatus).ToList().ForEach(Sub(f) f.Close())
+                                                End Sub
+                        tv.uAdmin = New Caliber.ucAdmin() With {.fTV = tv}
+                        GetType(Caliber.frmMain).GetProperty("mAdmin", Any).SetValue(Caliber.Globals.fMain, tv.uAdmin)
+                        host.Controls.Add(v)
+                        host.Show()
+                        Field(Of DevExpress.XtraBars.BarItem)(v, "tsbReload").PerformClick()
+                        Field(Of DevExpress.XtraBars.BarItem)(v, "tsbBulkPrint").PerformClick()
+                        Assert.True(v.vs.BulkPrintMode)
+                        Dim gv = Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(v, "gvMain")
+                        For Each r In Enumerable.Range(0, gv.RowCount).Select(Function(i) gv.GetDataRow(i)).Where(Function(x) {"V-2001", "V-2002"}.Contains(CStr(x("ViolationNumber"))))
+                            r("colPrint") = True
+                        Next
+                        Field(Of DevExpress.XtraBars.BarItem)(v, "tsbRunBulkPrint").PerformClick()
+                        Assert.False(showBatch)
+                        Assert.Equal(12, Field(Of Integer)(v, "mMaxPrintJobItemCount"))
+                        Assert.True(IO.File.Exists(Caliber.Globals.gUserSettingsPath & "vBulkSet.bin"))
+                    End Using
+                End Sub)
+    End Sub
+End Class
