@@ -843,10 +843,17 @@ Partial Public Class frmRunStatements
                         End If
 
                         ' The worker count is capped at the value from LoadMaxThreads.
+                        Dim sClientNote As String = "", sRemitAddress As String = "", sPayableTo As String = "", iStatementCount As Integer = 0
                         Parallel.For(0, candidateClients.Count, New ParallelOptions() With {.MaxDegreeOfParallelism = maxThreads},
                             Sub(i)
 
                                 Dim r = candidateClients(i)
+                                ProcessGroup(i, AdditionalByteDocuments, batchStatements, bLimitToMinMax, dmin, dmax, bHardCopiesForAll, bSavePDF, bIgnoreHold, bSendEmailStatements, bIncludeEmailStatements, wf, wfClientFiles, gCO, gOptionDoubleNames,
+                                             wftempFiles, TDA, tBalAcctIDs, sErrorString, TAPC, BeginDateOverride, EndDateOverride, dueDateoverride, bPDFasInvoices, bOverrideMailMatrix, sCouponNote, StatementObject, sFileName, sErrorString,
+                                             sAchStatementNote, sClientNote, iStatementCount, statementtotalCount, dlgBank, drCouponSetting, pdfwDoc, pdfwCopy, OptimalData, BACStatementData, LetterStreamData, SWDXMLData, PPPData,
+                                             sCouponOutputPrefix, ErrorList, CoupontypeID, wbankclientcode, clientSuffix, Maxdatacount, EmailAlerts, ClientBankAccts, sRemitAddress, sPayableTo, Provider,
+                                             bincludecoupon And bClientBankCouponSetting, ClientData, TransData, curStateLateFee, curStateLateFeePercentage, iStateLateDays, bStateZeroBalance, bStateACH, mailcode, couponcode,
+                                             start, CouponAlerts, r, bSupportQR, qrRequests, CynoViaAchList)
 
                             End Sub)
 

@@ -1118,8 +1118,8 @@ LANGUAGE sql AS $$ SELECT * FROM billing_statement_lines(NULL, p_UnitAccountID, 
 -- StatementDataLoader: "EXEC GetPeriodStatementDataByClient clientID, start, end" -> every account's lines of the client (the
 -- loader asks for the period in slices, keeping the first slice's opening and the last slice's closing balances), with what
 -- Statements prints beside them: the account number and group, the client's names, billing address and QR choice, the
--- entry's reference number, the recipient (the line's contact, at the home's address when the contact's is the home's) and
--- the home's address.
+-- entry's reference number, the recipient (the line's contact, at the home's address when the contact's is the home's),
+-- the home's address, the contact's mail / e-mail choice for statements and address, and the client's manager.
 DROP FUNCTION IF EXISTS GetPeriodStatementDataByClient(integer, timestamp, timestamp);
 CREATE OR REPLACE FUNCTION GetPeriodStatementDataByClient(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp)
 RETURNS TABLE (UnitAccountID integer, ContactID integer, TAcctID integer, TAcctName varchar, "Date" timestamp, Description varchar, Amount numeric(19,4),
@@ -1128,7 +1128,8 @@ RETURNS TABLE (UnitAccountID integer, ContactID integer, TAcctID integer, TAcctN
                BillingCity varchar, BillingState varchar, BillingZip varchar, BillingPhone varchar, IncludeQRCodeStatements boolean, RefNumber varchar,
                r_DisplayName varchar, r_Entity varchar, r_FirstName varchar, r_LastName varchar, r_InCareOf varchar, r_UnitNumber varchar,
                r_Address1 varchar, r_Address2 varchar, r_City varchar, r_State varchar, r_ZipCode varchar, r_Country varchar,
-               u_UnitNumber varchar, u_LotNumber varchar, u_Address1 varchar, u_Address2 varchar, u_City varchar, u_State varchar, u_ZipCode varchar)
+               u_UnitNumber varchar, u_LotNumber varchar, u_Address1 varchar, u_Address2 varchar, u_City varchar, u_State varchar, u_ZipCode varchar,
+               Email boolean, MailStatement boolean, EmailAddress varchar, Manager varchar)
 LANGUAGE sql AS $$
   SELECT l.*, ua.AccountNumber::varchar, COALESCE(ua.GroupID, u.GroupID), c.ClientName::varchar, c.LegalName::varchar, c.BillingAddress1::varchar,
          c.BillingAddress2::varchar, c.BillingCity::varchar, c.BillingState::varchar, c.BillingZip::varchar, c.BillingPhone::varchar,
@@ -1142,28 +1143,39 @@ LANGUAGE sql AS $$
          (CASE WHEN ct.ContactID IS NULL OR ct.SameAsUnit THEN u.State ELSE ct.State END)::varchar,
          (CASE WHEN ct.ContactID IS NULL OR ct.SameAsUnit THEN u.ZipCode ELSE ct.ZipCode END)::varchar,
          (CASE WHEN ct.ContactID IS NULL OR ct.SameAsUnit THEN u.Country ELSE ct.Country END)::varchar,
-         u.UnitNumber::varchar, u.LotNumber::varchar, u.Address1::varchar, u.Address2::varchar, u.City::varchar, u.State::varchar, u.ZipCode::varchar
+         u.UnitNumber::varchar, u.LotNumber::varchar, u.Address1::varchar, u.Address2::varchar, u.City::varchar, u.State::varchar, u.ZipCode::varchar,
+         COALESCE(m.Email, false), COALESCE(m.Mail, true), ct.Email1::varchar, trim(COALESCE(e.FirstName, '') || ' ' || COALESCE(e.LastName, ''))::varchar
   FROM billing_statement_lines(p_ClientID, NULL, p_StartDate, p_EndDate, false) l
   JOIN UnitAccounts ua ON ua.UnitAccountID = l.UnitAccountID JOIN Clients c ON c.ClientID = ua.ClientID
-  LEFT JOIN Units u ON u.UnitID = ua.UnitID LEFT JOIN Contacts ct ON ct.ContactID = l.ContactID
+  LEFT JOIN Units u ON u.UnitID = ua.UnitID LEFT JOIN Contacts ct ON ct.ContactID = l.ContactID LEFT JOIN Employees e ON e.EmployeeID = c.ManagerID
+  LEFT JOIN LATERAL (SELECT x.Mail, x.Email FROM GetMailingMatrixItemForUser('Statements', 0, l.ContactID) x LIMIT 1) m ON true
   LEFT JOIN ARTransactions a ON a.ARTransactionID = l.ARTransactionID AND l.ARTransactionID > 0
   ORDER BY 1, 2, 3, 9, 5, 11;
 $$;
 
 -- frmRunStatements: "EXEC [LoadUnitAccountsForStatementsFromClientByBank] clientID, bankID, 1, includeCurrent, includePrior" ->
 -- the client's accounts (current owners, and prior owners with includePrior) with owner, home and balance, when the client
--- banks at the bank.
+-- banks at the bank; with what ProcessGroup reads of each: the home's group, the client's code, legal name and statement
+-- note, the bank's remit address, and a statement hold of an open delinquency's stage.
+DROP FUNCTION IF EXISTS LoadUnitAccountsForStatementsFromClientByBank(integer, integer, integer, boolean, boolean);
+DROP FUNCTION IF EXISTS LoadUnitAccountsForStatementsFromClientByBankLimit(integer, integer, integer, boolean, boolean, numeric, numeric, timestamp);
+DROP FUNCTION IF EXISTS billing_statement_accounts(integer, integer, boolean, boolean);
 CREATE OR REPLACE FUNCTION billing_statement_accounts(p_ClientID integer, p_BankID integer, p_IncludeCurrent boolean, p_IncludePrior boolean)
 RETURNS TABLE (UnitAccountID integer, ClientID integer, AccountNumber varchar, DisplayName varchar, LotNumber varchar, UnitNumber varchar,
-               UnitAddress1 varchar, UnitCity varchar, UnitState varchar, UnitZipCode varchar, IsCurrent boolean, Balance numeric(19,4))
+               UnitAddress1 varchar, UnitCity varchar, UnitState varchar, UnitZipCode varchar, IsCurrent boolean, Balance numeric(19,4),
+               GroupID integer, ClientCode varchar, LegalName varchar, ClientStatementNote text, RemitAddress1 varchar, RemitAddress2 varchar,
+               RemitCity varchar, RemitState varchar, RemitZip varchar, StatementHold boolean)
 LANGUAGE sql AS $$
   SELECT ua.UnitAccountID, ua.ClientID, ua.AccountNumber::varchar,
          (SELECT c.DisplayName::varchar FROM LinkContactToUnitAccount l JOIN Contacts c ON c.ContactID = l.ContactID
           WHERE l.UnitAccountID = ua.UnitAccountID AND NOT COALESCE(l.IsDeleted, false) ORDER BY l.IsPrimary DESC, c.ContactID LIMIT 1),
          u.LotNumber::varchar, u.UnitNumber::varchar, u.Address1::varchar, u.City::varchar, u.State::varchar, u.ZipCode::varchar,
          COALESCE(ua.IsCurrent, true),
-         COALESCE((SELECT sum(t.Amount) FROM ARTransactions t WHERE t.UnitAccountID = ua.UnitAccountID AND NOT COALESCE(t.IsDeleted, false)), 0)::numeric(19,4)
-  FROM UnitAccounts ua LEFT JOIN Units u ON u.UnitID = ua.UnitID
+         COALESCE((SELECT sum(t.Amount) FROM ARTransactions t WHERE t.UnitAccountID = ua.UnitAccountID AND NOT COALESCE(t.IsDeleted, false)), 0)::numeric(19,4),
+         COALESCE(ua.GroupID, u.GroupID), c.ClientCode::varchar, c.LegalName::varchar, c.StatementNote, b.RemitAddress1::varchar, b.RemitAddress2::varchar,
+         b.RemitCity::varchar, b.RemitState::varchar, b.RemitZip::varchar,
+         EXISTS (SELECT 1 FROM LoadDelinquencyOpenProcesses(ua.ClientID, ua.UnitAccountID) d JOIN DelinquencyStages s ON s.StageID = d.StageID WHERE s.StatementHold)
+  FROM UnitAccounts ua LEFT JOIN Units u ON u.UnitID = ua.UnitID JOIN Clients c ON c.ClientID = ua.ClientID LEFT JOIN Banks b ON b.BankID = p_BankID
   WHERE ua.ClientID = p_ClientID AND NOT COALESCE(ua.IsDeleted, false)
     AND ((COALESCE(ua.IsCurrent, true) AND COALESCE(p_IncludeCurrent, true)) OR (NOT COALESCE(ua.IsCurrent, true) AND COALESCE(p_IncludePrior, false)))
     AND EXISTS (SELECT 1 FROM Accounts a WHERE a.ClientID = p_ClientID AND a.BankID = p_BankID AND NOT COALESCE(a.IsDeleted, false))
@@ -1173,7 +1185,9 @@ $$;
 CREATE OR REPLACE FUNCTION LoadUnitAccountsForStatementsFromClientByBank(p_ClientID integer, p_BankID integer, p_One integer,
                                                                          p_IncludeCurrent boolean, p_IncludePrior boolean)
 RETURNS TABLE (UnitAccountID integer, ClientID integer, AccountNumber varchar, DisplayName varchar, LotNumber varchar, UnitNumber varchar,
-               UnitAddress1 varchar, UnitCity varchar, UnitState varchar, UnitZipCode varchar, IsCurrent boolean, Balance numeric(19,4))
+               UnitAddress1 varchar, UnitCity varchar, UnitState varchar, UnitZipCode varchar, IsCurrent boolean, Balance numeric(19,4),
+               GroupID integer, ClientCode varchar, LegalName varchar, ClientStatementNote text, RemitAddress1 varchar, RemitAddress2 varchar,
+               RemitCity varchar, RemitState varchar, RemitZip varchar, StatementHold boolean)
 LANGUAGE sql AS $$ SELECT * FROM billing_statement_accounts(p_ClientID, p_BankID, p_IncludeCurrent, p_IncludePrior) $$;
 
 -- frmRunStatements (limited to balances): the same, with (max, min, endDate): the accounts whose balance at the end date
@@ -1181,10 +1195,13 @@ LANGUAGE sql AS $$ SELECT * FROM billing_statement_accounts(p_ClientID, p_BankID
 CREATE OR REPLACE FUNCTION LoadUnitAccountsForStatementsFromClientByBankLimit(p_ClientID integer, p_BankID integer, p_One integer,
     p_IncludeCurrent boolean, p_IncludePrior boolean, p_Max numeric, p_Min numeric, p_EndDate timestamp)
 RETURNS TABLE (UnitAccountID integer, ClientID integer, AccountNumber varchar, DisplayName varchar, LotNumber varchar, UnitNumber varchar,
-               UnitAddress1 varchar, UnitCity varchar, UnitState varchar, UnitZipCode varchar, IsCurrent boolean, Balance numeric(19,4))
+               UnitAddress1 varchar, UnitCity varchar, UnitState varchar, UnitZipCode varchar, IsCurrent boolean, Balance numeric(19,4),
+               GroupID integer, ClientCode varchar, LegalName varchar, ClientStatementNote text, RemitAddress1 varchar, RemitAddress2 varchar,
+               RemitCity varchar, RemitState varchar, RemitZip varchar, StatementHold boolean)
 LANGUAGE sql AS $$
   SELECT a.UnitAccountID, a.ClientID, a.AccountNumber, a.DisplayName, a.LotNumber, a.UnitNumber, a.UnitAddress1, a.UnitCity, a.UnitState, a.UnitZipCode,
-         a.IsCurrent, b.Balance
+         a.IsCurrent, b.Balance, a.GroupID, a.ClientCode, a.LegalName, a.ClientStatementNote, a.RemitAddress1, a.RemitAddress2, a.RemitCity, a.RemitState,
+         a.RemitZip, a.StatementHold
   FROM billing_statement_accounts(p_ClientID, p_BankID, p_IncludeCurrent, p_IncludePrior) a
   CROSS JOIN LATERAL (SELECT COALESCE(sum(t.Amount), 0)::numeric(19,4) AS Balance FROM ARTransactions t
                       WHERE t.UnitAccountID = a.UnitAccountID AND t.PostingDate <= p_EndDate AND NOT COALESCE(t.IsDeleted, false)) b
