@@ -970,3 +970,7 @@ UPDATE ImportDefinitions SET DefinitionBlob = convert_to(replace(replace(replace
   '<Transforms><Transform><TransformType>1</TransformType><Delimiter>,</Delimiter><SectionCount>5</SectionCount><UseSectionNumber>1</UseSectionNumber>' ||
   '<SourceColName>Data</SourceColName><DestColName>PostingCode</DestColName></Transform></Transforms></Column>'), 'UTF8')
 WHERE DefinitionName = 'First Community Bank Lockbox';
+
+-- Coupons and statements (issue 32, points 16-17, helper h3): the link a coupon's QR code opens (QRGenerator's
+-- DefaultQRCodeURL: {0} the management company's customer id, {1} the campaign).
+INSERT INTO Settings (SettingName, SettingValue) VALUES ('DefaultQRCodeURL', 'https://pay.example/{0}/{1}');

@@ -1435,7 +1435,7 @@ Public Class Enums
         HoaMailersStyle = 43
         LetterStreamStyle = 44
         OptimalCoupons = 45
-        OptimalOutsourcingStyle = 46
+        OptimalOutsourcingStyle = OptimalOutsourcing ' the client setting frmRunCoupons opens the Optimal coupon list for
         OptimalOutsourcingStyleAdvanced = 47
         PagePerPageStyle = 48
         Print = 49

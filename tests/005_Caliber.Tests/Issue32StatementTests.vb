@@ -23,17 +23,20 @@ Public Class Issue32StatementTests
     End Sub
 
     Private Shared Function Member(o As Object, name As String) As Object
-        Return o.GetType().GetField(name, Any).GetValue(o)
+        Return o.GetType().GetField(name, Any)?.GetValue(o)
     End Function
 
-    ' The transaction accounts: all; the dates: as proposed; a message: OK.
-    Private Shared Sub Answer()
+    ' The transaction accounts: all; the dates: as proposed; the output folder: the one given; a message: OK or Yes.
+    Private Shared Sub Answer(Optional folder As String = "")
         For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToArray()
             If TypeOf f Is SharedObjects.frmSelectTAcct Then Member(f, "_chkAllClient").Checked = True
             If TypeOf f Is SharedObjects.frmSelectTAcct OrElse TypeOf f Is SharedObjects.frmSelStatementDates Then
                 Member(f, "_btnSave").PerformClick()
+            ElseIf TypeOf Member(f, "owner") Is FolderBrowserDialog Then
+                CType(Member(f, "owner"), FolderBrowserDialog).SelectedPath = folder
+                f.DialogResult = DialogResult.OK
             Else
-                f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Visible AndAlso b.Text.Replace("&", "") = "OK")?.PerformClick()
+                f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Visible AndAlso {"OK", "Yes"}.Contains(b.Text.Replace("&", "")))?.PerformClick()
             End If
         Next
     End Sub
@@ -68,5 +71,35 @@ Public Class Issue32StatementTests
         Assert.Contains("$150.00", shown)
         Assert.Contains("$25.00", shown)
         Assert.DoesNotContain("WCH-0001", shown)
+    End Sub
+
+    ' Coupons (issue 32, point 17): Create Coupons (frmRunCoupons) for Willow Creek HOA's quarterly
+    ' assessment from 1/1/2026, ACH homes included, into a chosen folder: the association's coupon
+    ' type (Optimal) writes its coupon list, a line for each home.
+    <Fact>
+    Public Sub CreateCoupons_ForWillowCreek_WritesACouponLineForEachHome()
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "coupons-" & Guid.NewGuid().ToString("N")), er As String = ""
+        IO.Directory.CreateDirectory(folder)
+        Dim oldHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", folder)
+        ' The connection the user saved, which the coupon output's settings lookups read.
+        Assert.True(New CaliberData.ConnectionSettings With {.ConnectionString = mDB.Data.ConnectionString, .ConnectionType = AlmeVo.Enums.ConnectionTypes.DirectOnly}.Save(er), er)
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmRunCoupons(), answerer As New Timer With {.Interval = 300, .Enabled = True}
+                        AddHandler answerer.Tick, Sub() Answer(folder)
+                        f.Show()
+                        Member(f, "_dtpStartDate").Value = New Date(2026, 1, 1)
+                        Dim tree = CType(Member(f, "_tvMain"), DevExpress.XtraTreeList.TreeList)
+                        Dim client = tree.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().First(Function(n) CStr(n.GetValue(0)) = "Willow Creek HOA")
+                        client.Checked = True
+                        For Each r As DevExpress.XtraTreeList.Nodes.TreeListNode In client.Nodes : r.Checked = True : Next
+                        f.GetType().GetMethod("btnRun_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
+                        Dim clock = Stopwatch.StartNew()
+                        Do Until f.DialogResult = DialogResult.OK OrElse clock.Elapsed.TotalSeconds > 60 : Application.DoEvents() : Loop
+                    End Using
+                End Sub)
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", oldHome)
+        Dim lines = IO.File.ReadAllLines(IO.Directory.GetFiles(folder, "Optimal_Coupons_*.csv").Single())
+        Assert.Equal({"WCH-0001-01", "WCH-0002-01", "WCH-0003-01"}, lines.Skip(1).Select(Function(l) l.Split(","c)(0)).ToArray())
     End Sub
 End Class
