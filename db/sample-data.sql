@@ -974,3 +974,8 @@ WHERE DefinitionName = 'First Community Bank Lockbox';
 -- Coupons and statements (issue 32, points 16-17, helper h3): the link a coupon's QR code opens (QRGenerator's
 -- DefaultQRCodeURL: {0} the management company's customer id, {1} the campaign).
 INSERT INTO Settings (SettingName, SettingValue) VALUES ('DefaultQRCodeURL', 'https://pay.example/{0}/{1}');
+-- Lockbox (issue 32, point 18, helper h3): Tom Baker's late fee is charged in the ledger of the assessment it is late on
+-- (Assessments), as the delinquency run charges its fees (in the late charge's transaction account); a payment applies
+-- only to charges of its own ledger, and the lockbox posts into the association's default one, so a 175.00 check pays both.
+UPDATE ARTransactions a SET TAcctID = 1 FROM UnitAccounts ua
+WHERE ua.UnitAccountID = a.UnitAccountID AND ua.AccountNumber = 'WCH-0003' AND a.Description = 'Late Fee' AND a.TAcctID = 2;

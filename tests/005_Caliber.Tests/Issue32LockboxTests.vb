@@ -37,5 +37,9 @@ Public Class Issue32LockboxTests
         Dim posted As New DataTable
         Assert.True(mDB.Data.SelectFillTable("SELECT UnitAccountID, Amount FROM ARTransactions WHERE Description = 'Lockbox test' ORDER BY UnitAccountID", posted, er, ""), er)
         Assert.Equal({"2:-50", "3:-175"}, posted.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString() & ":" & CDec(r(1)).ToString("0")).ToArray())
+        ' Each is applied whole: WCH-0003's 175.00 to its assessment and its late fee.
+        Dim applied As New DataTable
+        Assert.True(mDB.Data.SelectFillTable("SELECT sum(p.Amount) FROM AppliedPayments p JOIN ARTransactions t ON t.ARTransactionID = p.ARTransPaymentID WHERE t.Description = 'Lockbox test' GROUP BY t.UnitAccountID ORDER BY t.UnitAccountID", applied, er, ""), er)
+        Assert.Equal({"50", "175"}, applied.Rows.Cast(Of DataRow).Select(Function(r) CDec(r(0)).ToString("0")).ToArray())
     End Sub
 End Class

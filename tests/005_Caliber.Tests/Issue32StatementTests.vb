@@ -41,7 +41,7 @@ Public Class Issue32StatementTests
         Next
     End Sub
 
-    ' The PDF holds a statement of each home that owes (WCH-0002 50.00; WCH-0003 150.00 and its fee).
+    ' The PDF holds a statement of each home that owes (WCH-0002 50.00; WCH-0003 175.00, its assessment and fee).
     <Fact>
     Public Sub CreateStatements_ForWillowCreek_PrintsEachOwingHome()
         Dim folder As String = StaticObjects.Classes.UnifiedUserSettingsPath.gUnifiedUserSettingsPath & "Statements"
@@ -68,8 +68,7 @@ Public Class Issue32StatementTests
         Assert.Contains("WCH-0002", shown)
         Assert.Contains("$50.00", shown)
         Assert.Contains("WCH-0003", shown)
-        Assert.Contains("$150.00", shown)
-        Assert.Contains("$25.00", shown)
+        Assert.Contains("$175.00", shown)
         Assert.DoesNotContain("WCH-0001", shown)
     End Sub
 

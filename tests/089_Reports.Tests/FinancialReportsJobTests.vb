@@ -25,12 +25,12 @@ Public Class FinancialReportsJobTests
         Return report.mHTML
     End Function
 
-    ' AR aging: at the end of March Tom Baker's home owes its January late fee (25) on the fee account,
-    ' 60 days late; the homes owe 225 in all; James Carter's home, paid up, is left out.
+    ' AR aging: at the end of March Tom Baker's home owes its January assessment and late fee (175) on the
+    ' assessments account; the homes owe 225 in all; James Carter's home, paid up, is left out.
     <Fact>
     Public Sub ARAging_ShowsEachHomesOpenBalanceByTransactionAccount()
         Dim html = Run(New Reports.ARAgingReport(mCP, 1, "Accounts Receivable Aging Report", "Willow Creek HOA", #3/31/2026#, False, False, False))
-        Assert.Contains("<td>WCH-0003</td><td align=""left"">Fees</td><td align=""right"">$25.00</td><td align=""right""></td><td align=""right""></td><td align=""right"">$25.00</td>", html)
+        Assert.Contains("<td>WCH-0003</td><td align=""left"">Assessments</td><td align=""right"">$175.00</td><td align=""right""></td><td align=""right""></td><td align=""right"">$175.00</td>", html)
         Assert.Contains("<b>Totals:</b></td><td class=""total"" align=""right"">$225.00</td>", html)
         Assert.DoesNotContain("WCH-0001", html)
     End Sub
