@@ -979,3 +979,13 @@ INSERT INTO Settings (SettingName, SettingValue) VALUES ('DefaultQRCodeURL', 'ht
 -- only to charges of its own ledger, and the lockbox posts into the association's default one, so a 175.00 check pays both.
 UPDATE ARTransactions a SET TAcctID = 1 FROM UnitAccounts ua
 WHERE ua.UnitAccountID = a.UnitAccountID AND ua.AccountNumber = 'WCH-0003' AND a.Description = 'Late Fee' AND a.TAcctID = 2;
+-- Outgoing ACH (issue 32, point 19, helper h3): both vendors are paid by ACH, their bank details kept as the vendor's Save
+-- keeps them (ENCRYPT64 of routing 123000848, accounts 000777111 and 000777222), and each association owes one such
+-- payment from its operating cash at First Community Bank, in no ACH file yet.
+UPDATE Vendors SET ACHActive = true, ACHBankName = 'Springfield Savings', ACHRoutingNumber = 'Vgza4/XoOmb8NxuRuGrk5Q==',
+  ACHAccountNumber = CASE VendorCode WHEN 'GREEN' THEN '6R7rlYwQyREEC22jdwJEiA==' ELSE 'ZIG/NtCCNREHBdHgG8jLvQ==' END WHERE VendorCode IN ('GREEN', 'SPARK');
+INSERT INTO Payments (ClientID, PaymentGLAccountID, PaymentCCID, PayeeName, PayeeType, PayeeID, PaymentType, Amount, PaymentDate, Memo, CreatedBy)
+SELECT a.ClientID, a.AccountID, (SELECT min(k.CostCenterID) FROM CostCenters k WHERE k.ClientID = a.ClientID), v.CompanyName, 14, v.VendorID, 7, x.Amount,
+       '2026-03-02', x.Memo, 1
+FROM (VALUES ('GREEN', 1, 450.00, 'March grounds maintenance'), ('SPARK', 2, 275.00, 'Lobby lighting repair')) AS x(Code, ClientID, Amount, Memo)
+JOIN Vendors v ON v.VendorCode = x.Code JOIN Accounts a ON a.ClientID = x.ClientID AND a.AccountName = 'Operating Cash';

@@ -928,7 +928,7 @@ CREATE TABLE IF NOT EXISTS Vendors (
   CombinePayments boolean DEFAULT false,
   ACHActive boolean DEFAULT false,
   ACHBankName varchar(100),
-  ACHRoutingNumber varchar(20),
+  ACHRoutingNumber varchar(100),
   ACHAccountNumber varchar(100),
   VAcctNumber varchar(50),
   VAcctTypeID integer DEFAULT 0,

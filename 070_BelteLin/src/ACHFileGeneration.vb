@@ -1328,7 +1328,7 @@ Public Class ACHFileGeneration
             Next
 
             For Each cr As Integer In lClients
-                Dim achDsc As String = ""
+                Dim achDsc As String = ACHDescription
                 If achDsc.Trim = "" Then achDsc = "Payment"
                 batchRecord = Nothing
 

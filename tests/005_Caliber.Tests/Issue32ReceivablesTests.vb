@@ -156,25 +156,42 @@ Public Class Issue32ReceivablesTests
         Assert.Equal({"WCH-0002", "WCH-0003"}, ds.Tables("Interest").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("AccountNumber"))).Distinct().OrderBy(Function(x) x).ToArray())
     End Sub
 
-    ' Outgoing ACH (frmMain, AP > outgoing ACH file): a vendor payment by ACH from the operating
-    ' cash of Willow Creek (its PaymentGLAccountID, as SavePayment keeps it) is offered under the
-    ' association for the bank's file.
+    ' Outgoing ACH (frmMain, AP > outgoing ACH file): the vendor payments by ACH from the operating
+    ' cash of each association (their PaymentGLAccountID, as SavePayment keeps it) are offered under
+    ' their association for the bank's file.
     <Fact>
     Public Sub OutgoingACH_OffersThePaymentFromTheBanksAccount()
         Dim er As String = ""
-        Assert.True(mDB.Data.ExecuteSQL("INSERT INTO Payments (ClientID, PaymentGLAccountID, PaymentCCID, PayeeName, PayeeType, PayeeID, PaymentType, Amount, PaymentDate, CreatedBy) " &
-                                        "VALUES (1, 1, 1, 'Green Lawn Care', 14, 1, 7, 120, '2026-03-01', 1)", er), er)
         Dim mds As New DataSet
         Assert.True(mDB.Data.SelectFill("EXEC GetOutgoingACHClientsPerBank 1, " & AlmeVo.xNullFunctions.dNull(New Date(2026, 3, 31), 1), "Clients", mds, er), er)
         Assert.True(mDB.Data.SelectFill("EXEC GetOutgoingACHClientItemsPerBank 1, " & AlmeVo.xNullFunctions.dNull(New Date(2026, 3, 31), 1), "Items", mds, er), er)
         Sta.Run(Sub()
                     Using f As New Caliber.frmClientAndpaymentSelect(mds)
                         Dim tree = CType(Member(f, "_tvMain"), DevExpress.XtraTreeList.TreeList)
-                        Dim client = Assert.Single(tree.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)())
-                        Assert.Equal("Willow Creek HOA", CStr(client.GetValue(0)))
-                        Assert.StartsWith("Green Lawn Care", CStr(Assert.Single(client.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)()).GetValue(0)))
+                        Dim client = tree.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().Single(Function(n) CStr(n.GetValue(0)) = "Willow Creek HOA")
+                        Assert.StartsWith("Greenway Landscaping", CStr(Assert.Single(client.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)()).GetValue(0)))
                     End Using
                 End Sub)
+    End Sub
+
+    ' Outgoing ACH file (frmMain's worker, BuildOutgoingNachaFile): the two vendor payments of First
+    ' Community Bank's associations become credits to each vendor's bank account, under the entered
+    ' description.
+    <Fact>
+    Public Sub OutgoingACHFile_CreditsEachVendorsAccount()
+        Dim er As String = "", bank As Common_Objects.Bank = Nothing
+        Dim ds As New DataSet
+        Assert.True(mDB.Data.SelectFill("EXEC LoadBanks", "B", ds, er), er)
+        bank = New Common_Objects.Bank(ds.Tables("B").Select("BankID = 1").Single())
+        Assert.True(mDB.Data.SelectFill("EXEC GetOutgoingACHClientItemsPerBank 1, " & AlmeVo.xNullFunctions.dNull(New Date(2026, 3, 31), 1), "Items", ds, er), er)
+        Dim items As New DataSet
+        items.Tables.Add(ds.Tables("Items").Copy())
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "nacha-" & Guid.NewGuid().ToString("N") & ".txt")
+        Assert.True(New BelteLin.ACHFileGeneration(bank.UnbalancedACH, mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType).BuildOutgoingNachaFile(er, file, items, bank, "VENDORPAY", New Date(2026, 3, 5),
+                                                                                     mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, ""), er)
+        Dim lines = IO.File.ReadAllLines(file)
+        Assert.Equal({"622123000848000777222        0000027500", "622123000848000777111        0000045000"}, lines.Where(Function(l) l.StartsWith("622")).Select(Function(l) l.Substring(0, 39)).ToArray())
+        Assert.All(lines.Where(Function(l) l.StartsWith("5")), Sub(l) Assert.Equal("VENDORPAY ", l.Substring(53, 10)))
     End Sub
 
     ' Delinquency (frmMain, Run Delinquency Process): once the payments are applied, the sample
