@@ -120,6 +120,7 @@ Public Class Issue31ProcTests
             "FROM Violations v, Templates t WHERE v.ViolationNumber IN ('V-2001', 'V-2002') AND t.Name = 'Fence Violation Notice'", er), er)
         Caliber.Globals.gUserSettingsPath = IO.Path.Combine(IO.Path.GetTempPath(), "issue31-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
         IO.Directory.CreateDirectory(Caliber.Globals.gUserSettingsPath)
+        AlmeVo.Globals.gUserSettingsPath = Caliber.Globals.gUserSettingsPath ' the viewer's own settings (vset.bin) start unsaved too
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
         Sta.Run(Sub()
                     Caliber.Globals.fMain = New Caliber.frmMain()
