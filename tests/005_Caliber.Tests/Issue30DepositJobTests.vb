@@ -35,7 +35,7 @@ Public Class Issue30DepositJobTests
     ' Two checks (50.00 from Ana Silva, 175.00 from James Carter), each found by the owner search (its
     ' grid showing the owner's name), entered with the payment code and posted: a payment on each
     ' home's account and one deposit in the ledger, Operating Cash against Homeowner Receivables.
-    <Fact(Skip:="hangs when not the first window test of the run: under Mono its load's BackgroundWorker reports to the process's first UI thread; passes alone")>
+    <Fact>
     Public Sub DepositOfTwoChecks_PostsAPaymentOnEachHomesAccount()
         Sta.Run(Sub()
                     Using f As New Caliber.frmDepositEntry(), answering As New Timer With {.Interval = 300, .Enabled = True}

@@ -13,7 +13,9 @@ Public Module Sta
                                           Try
                                               ' The UI thread's context, as the program's message loop (My.Application) sets it: a
                                               ' BackgroundWorker started here then reports back on this thread. (Mono's own
-                                              ' WindowsFormsSynchronizationContext posts to the process's first UI thread.)
+                                              ' WindowsFormsSynchronizationContext posts to the process's first UI thread, and
+                                              ' each control made would install it again in place of this one.)
+                                              WindowsFormsSynchronizationContext.AutoInstall = False
                                               Threading.SynchronizationContext.SetSynchronizationContext(New ThreadContext())
                                               body()
                                           Catch ex As Exception
