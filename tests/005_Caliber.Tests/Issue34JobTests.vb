@@ -152,6 +152,8 @@ Public Class Issue34JobTests
                         host.Controls.Add(uc)
                         host.Show()
                         uc.LoadControl(docs, 1, AlmeVo.Enums.ObjectTypes.Note, 0, False, AlmeVo.Enums.NoteTypes.Violation, SharedObjects.Globals.gUsr)
+                        ' The file is dropped once the list has loaded (its worker empties the list first).
+                        Do While Field(Of System.ComponentModel.BackgroundWorker)(uc, "_bwLoad").IsBusy : Application.DoEvents() : Loop
                         Dim data As New DataObject(DataFormats.FileDrop, New String() {file})
                         Invoke(uc, "gcMain_DragDrop", Nothing, New DragEventArgs(data, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
                     End Using
