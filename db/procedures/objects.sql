@@ -7,7 +7,8 @@
 -- ===== Associations (Client) =====
 
 -- A client with the names its loads join in (manager, unit and common area counts, the master AP GL
--- setting, IsRentalClient: the client's main module):
+-- setting, IsRentalClient: the client's main module; Children and GroupChildren, the sub-clients and groups under it and how
+-- many of those are groups, as LoadChildClients counts them for the templates tree):
 -- the row that Client's constructor and LoadFull read.
 DROP VIEW IF EXISTS ClientDetail CASCADE;
 CREATE VIEW ClientDetail AS
@@ -16,7 +17,10 @@ CREATE VIEW ClientDetail AS
          (SELECT count(*)::integer FROM Units u WHERE u.ClientID = c.ClientID AND NOT u.IsDeleted) AS UnitCount,
          (SELECT count(*)::integer FROM CommonAreas a WHERE a.ClientID = c.ClientID AND NOT a.IsDeleted) AS CommonAreaCount,
          (SELECT m.APGLSettingID::text FROM MgmtCoSettings m WHERE NOT m.IsDeleted ORDER BY m.MgmtCoID LIMIT 1) AS MasterAPGLSetting,
-         c.MainModule AS IsRentalClient
+         c.MainModule AS IsRentalClient,
+         ((SELECT count(*) FROM Clients x WHERE x.ParentType = 1 AND x.ParentID = c.ClientID AND NOT COALESCE(x.IsDeleted, false))
+          + (SELECT count(*) FROM Groups g WHERE g.ClientID = c.ClientID AND NOT COALESCE(g.IsDeleted, false)))::integer AS Children,
+         (SELECT count(*) FROM Groups g WHERE g.ClientID = c.ClientID AND NOT COALESCE(g.IsDeleted, false))::integer AS GroupChildren
   FROM Clients c;
 
 -- Client lists (ucVendorInfo, frmAPPSchedulerSettings, frmTemplatesCE): "EXEC LoadClients <UserID>, <DivisionID>"

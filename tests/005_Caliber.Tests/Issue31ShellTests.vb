@@ -141,7 +141,7 @@ Public Class Issue31ShellTests
 
     ' Templates (frmTemplatesCE, grouped by usage): the usages that have templates are listed, and
     ' a usage opened lists its templates (a template may serve two usages).
-    <Fact(Skip:="its load stops on the sample book: LoadClients gives no Children/GroupChildren, which the tree reads for a client in no division (Harbor View Rentals)")>
+    <Fact>
     Public Sub Templates_ListTheUsagesAndEachUsagesTemplates()
         Sta.Run(Sub()
                     Using f As New Caliber.frmTemplatesCE()
