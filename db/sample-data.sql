@@ -970,3 +970,12 @@ UPDATE ImportDefinitions SET DefinitionBlob = convert_to(replace(replace(replace
   '<Transforms><Transform><TransformType>1</TransformType><Delimiter>,</Delimiter><SectionCount>5</SectionCount><UseSectionNumber>1</UseSectionNumber>' ||
   '<SourceColName>Data</SourceColName><DestColName>PostingCode</DestColName></Transform></Transforms></Column>'), 'UTF8')
 WHERE DefinitionName = 'First Community Bank Lockbox';
+
+-- Issue 31, left points (helper h2). The client contact report's End Date: Linda Park sits on the board until 1/31/2027
+-- and on the architectural committee until 6/30/2027.
+UPDATE LinkContactToContactGroup l SET EndDate = '2027-01-31' FROM ClientContacts cc
+WHERE cc.ClientContactID = l.ContactID AND cc.Name = 'Linda Park' AND l.Title = 'President';
+INSERT INTO LinkContactToContactGroup (ContactGroupID, ContactID, Title, StartDate, EndDate, ContactType, CreatedBy)
+SELECT g.GroupID, cc.ClientContactID, 'Member', '2025-07-01', '2027-06-30', 0, 1 FROM ContactGroups g JOIN ClientContacts cc ON cc.ClientID = g.ClientID AND cc.Name = 'Linda Park'
+WHERE g.ClientID = 1 AND g.GroupName = 'Architectural Committee'
+  AND NOT EXISTS (SELECT 1 FROM LinkContactToContactGroup l WHERE l.ContactGroupID = g.GroupID AND l.ContactID = cc.ClientContactID);

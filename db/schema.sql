@@ -26,14 +26,16 @@ END $$;
 UPDATE pg_cast SET castcontext = 'a' WHERE castsource = 'integer'::regtype AND casttarget = 'boolean'::regtype;
 -- The T-SQL text a caller hands to a procedure to run inside it (a column list, a WHERE fragment) reaches no stand-in:
 -- ISNULL stands as isnull; tsql_text turns, outside its quoted strings, x.[Name] into x."name", [Heading] and an unquoted
--- heading after AS into "Heading" (T-SQL keeps a heading's case), dbo.F into F, and ISNULL(x, 0) <> '' into
+-- heading after AS into "Heading" (T-SQL keeps a heading's case), dbo.F into F, CONVERT(a text type, x) into (''||x) (x as text),
+-- DATEPART(part, x) into EXTRACT(part FROM x), and ISNULL(x, 0) <> '' into
 -- ISNULL(x, 0) <> 0 (T-SQL reads that '' as 0), and in a column list (list) x.Name into x.Name AS "Name", T-SQL's heading; after a space (the stand-in trims the text it is handed); tsql_open runs it as the named cursor that the stand-in reads as rows.
 CREATE OR REPLACE FUNCTION isnull(anycompatible, anycompatible) RETURNS anycompatible LANGUAGE sql IMMUTABLE AS 'SELECT COALESCE($1, $2)';
 CREATE OR REPLACE FUNCTION isnull(boolean, integer) RETURNS boolean LANGUAGE sql IMMUTABLE AS 'SELECT COALESCE($1, $2 <> 0)';
 CREATE OR REPLACE FUNCTION tsql_text(s text, list boolean DEFAULT false) RETURNS text LANGUAGE sql IMMUTABLE AS $$
   SELECT coalesce(' ' || string_agg(CASE WHEN t LIKE '''%' THEN t
       WHEN t LIKE '[%' THEN '"' || replace(CASE WHEN p LIKE '%.' THEN lower(substr(t, 2, length(t) - 2)) ELSE substr(t, 2, length(t) - 2) END, ']]', ']') || '"'
-      ELSE regexp_replace(regexp_replace(t, '\mdbo\.', '', 'gi'), '\mAS\s+([A-Za-z_]\w*)\M', 'AS "\1"', 'gi') END, '' ORDER BY n), '')
+      ELSE regexp_replace(regexp_replace(regexp_replace(regexp_replace(t, '\mdbo\.', '', 'gi'), '\mAS\s+([A-Za-z_]\w*)\M', 'AS "\1"', 'gi'),
+        '\mCONVERT\s*\(\s*n?(var)?char\s*(\(\s*\w+\s*\))?\s*,', '(''''||', 'gi'), '\mDATEPART\s*\(\s*(\w+)\s*,', 'EXTRACT(\1 FROM ', 'gi') END, '' ORDER BY n), '')
   FROM (SELECT m[1] AS t, lag(m[1]) OVER (ORDER BY n) AS p, n
         FROM regexp_matches(regexp_replace(CASE WHEN list THEN regexp_replace(coalesce(s, ''), '(^|,)\s*(\w+)\.(\[[^]]*\]|\w+)\s*(?=,|$)', '\1 \2.\3 AS \3', 'g') ELSE coalesce(s, '') END, '(isnull\([^()]*,\s*0\)\s*<>\s*)''''', '\10', 'gi'),
                             '(''(?:[^'']|'''')*''|\[(?:[^]]|\]\])*\]|[^''[]+)', 'g') WITH ORDINALITY AS x(m, n)) y

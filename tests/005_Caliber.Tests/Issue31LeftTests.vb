@@ -1,0 +1,68 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+' The points of issue 31 left after its first session, each through the program's own form on the
+' sample book, from the point behind the edition check.
+Public Class Issue31LeftTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+
+    Public Sub New(db As LocalDatabase)
+        Caliber.Globals.DT = db.Data
+        Common_Objects.Globals.DT = db.Data
+        Reports.Globals.DT = db.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+        Caliber.Globals.gCore = New DataCore.Core(db.Data)
+        Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(dir)
+        Caliber.Globals.gUserSettingsPath = dir & IO.Path.DirectorySeparatorChar
+    End Sub
+
+    Private Shared Function Member(f As Object, name As String) As Object
+        Dim t As Type = f.GetType()
+        Do Until t.GetField(name, Any) IsNot Nothing OrElse t.GetProperty(name, Any) IsNot Nothing
+            t = t.BaseType
+        Loop
+        Return If(t.GetField(name, Any)?.GetValue(f), t.GetProperty(name, Any).GetValue(f))
+    End Function
+
+    Private Shared Sub Invoke(f As Object, name As String, ParamArray args As Object())
+        f.GetType().GetMethod(name, Any).Invoke(f, args)
+    End Sub
+
+    ' The report the program's report viewer shows last.
+    Private Shared Function ShownReport() As String
+        Dim srv = ReportGenUtility.Functions.SRV
+        Dim html = CType(Member(srv, "mRB"), CommonClasses.ReportBase).mHTML
+        srv.Close()
+        ReportGenUtility.Functions.KillSRV()
+        Return html
+    End Function
+
+    ' Client contact report (Contacts toolbox, Print, every group checked, Select): each group lists
+    ' its member with the term's end date as month/day/year.
+    <Fact>
+    Public Sub ClientContactReport_ShowsTheTermsEndDates()
+        Sta.Run(Sub()
+                    Using f As New frmDXClientContacts(), answer As New Timer With {.Interval = 200, .Enabled = True}
+                        AddHandler answer.Tick, Sub()
+                                                    Dim o = Application.OpenForms.OfType(Of frmClientContactsReportOptions)().FirstOrDefault()
+                                                    If o Is Nothing OrElse Not o.Visible Then Return
+                                                    answer.Stop()
+                                                    Dim groups = CType(Member(o, "clstGroups"), ControlsLib.TGCheckedListBox)
+                                                    For i = 0 To groups.Items.Count - 1 ' as a click on its box: shown and kept checked
+                                                        groups.SetItemChecked(i, True)
+                                                        groups.Items.SetItemChecked(i, True)
+                                                    Next
+                                                    Invoke(o, "btnSelect_Click", Nothing, EventArgs.Empty)
+                                                End Sub
+                        f.LoadForm(1, "Willow Creek HOA")
+                        Invoke(f, "tsbPrint_ItemClick", Nothing, Nothing)
+                        Dim html = ShownReport()
+                        Assert.Matches("Architectural Committee[\s\S]*Linda Park[\s\S]*6/30/2027[\s\S]*Board of Directors[\s\S]*Linda Park[\s\S]*1/31/2027", html)
+                    End Using
+                End Sub)
+    End Sub
+End Class
