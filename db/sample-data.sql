@@ -971,8 +971,17 @@ UPDATE ImportDefinitions SET DefinitionBlob = convert_to(replace(replace(replace
   '<SourceColName>Data</SourceColName><DestColName>PostingCode</DestColName></Transform></Transforms></Column>'), 'UTF8')
 WHERE DefinitionName = 'First Community Bank Lockbox';
 
--- Issue 31, left points (helper h2). The client contact report's End Date: Linda Park sits on the board until 1/31/2027
--- and on the architectural committee until 6/30/2027.
+-- Issue 31, left points (helper h2). Maintenance-company employees (frmMaintenanceCompany, LoadMaintenanceCompanyEmployees,
+-- the Work Log): Greenway Landscaping works as the maintenance company's crew, with two staff at an hourly rate, each
+-- assigned one of the memorized work orders. The client contact report's End Date: Linda Park sits on the board until
+-- 1/31/2027 and on the architectural committee until 6/30/2027.
+UPDATE Vendors SET MaintenanceCompany = true WHERE CompanyName = 'Greenway Landscaping';
+INSERT INTO VendorContacts (VendorID, Name, Title, Phone, Email, MaintenanceCompany, HourlyRate)
+SELECT v.VendorID, x.Name, 'Crew member', x.Phone, x.Email, true, x.Rate FROM Vendors v
+  CROSS JOIN (VALUES ('Omar Haddad', '555-0402', 'omar@greenway.example.com', 45), ('Rosa Diaz', '555-0403', 'rosa@greenway.example.com', 38)) x(Name, Phone, Email, Rate)
+WHERE v.CompanyName = 'Greenway Landscaping' AND NOT EXISTS (SELECT 1 FROM VendorContacts c WHERE c.VendorID = v.VendorID AND c.Name = x.Name);
+UPDATE MaintenanceProblems p SET AssignedTo = c.VContactID FROM VendorContacts c
+WHERE c.Name = CASE p.WorkOrderNumber WHEN 'WO-1001' THEN 'Omar Haddad' WHEN 'WO-1002' THEN 'Rosa Diaz' END;
 UPDATE LinkContactToContactGroup l SET EndDate = '2027-01-31' FROM ClientContacts cc
 WHERE cc.ClientContactID = l.ContactID AND cc.Name = 'Linda Park' AND l.Title = 'President';
 INSERT INTO LinkContactToContactGroup (ContactGroupID, ContactID, Title, StartDate, EndDate, ContactType, CreatedBy)

@@ -1934,10 +1934,12 @@ LANGUAGE sql STABLE AS $$
   SELECT e.EmployeeID, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')) FROM Employees e WHERE NOT e.IsDeleted ORDER BY 2
 $$;
 
--- frmMaintenanceReportOptions: "EXEC LoadMaintenanceCompanyEmployees" -> ID, Name of the company's employees.
+-- frmMaintenanceReportOptions: "EXEC LoadMaintenanceCompanyEmployees" -> ID, Name of the company's employees: the vendor
+-- contacts that frmMaintenanceCompany marks as the staff of its vendors (what a work order's AssignedTo names).
 CREATE OR REPLACE FUNCTION LoadMaintenanceCompanyEmployees() RETURNS TABLE (ID integer, Name text)
 LANGUAGE sql STABLE AS $$
-  SELECT e.EmployeeID, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')) FROM Employees e WHERE NOT e.IsDeleted ORDER BY 2
+  SELECT c.VContactID, c.Name::text FROM VendorContacts c JOIN Vendors v ON v.VendorID = c.VendorID AND coalesce(v.MaintenanceCompany, false) AND NOT v.IsDeleted
+  WHERE c.MaintenanceCompany AND NOT c.IsDeleted ORDER BY 2
 $$;
 
 -- Group.LoadProblems: "EXEC LoadMaintenanceProblems <RefID>, <RefType>" -> the object's maintenance problems

@@ -2126,7 +2126,7 @@ CREATE VIEW ProblemViewerRow AS
        WHERE p.RefType = 3 AND ua.UnitID = p.RefID AND NOT ua.IsDeleted ORDER BY ua.IsCurrent DESC, l.IsPrimary DESC LIMIT 1) AS DisplayName,
       p.KBCatID, k.CategoryName::varchar AS CategoryName, p.KBItemID, i.ItemName::varchar AS ItemName, k.CategoryName::varchar AS MaintenanceType,
       p.InspectorID, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, ''))::varchar AS Inspector, p.VendorID,
-      coalesce(v.CompanyName, v.VendorName)::varchar AS Vendor, p.AssignedTo, trim(coalesce(a.FirstName, '') || ' ' || coalesce(a.LastName, ''))::varchar AS AssignedToName,
+      coalesce(v.CompanyName, v.VendorName)::varchar AS Vendor, p.AssignedTo, a.Name::varchar AS AssignedToName,
       p.RequestedBy, p.RequestedBy::varchar AS colRequestedByString, p.Description, p.ProblemDate, p.ProblemDate AS ViolationDate,
       CASE WHEN p.DeadlineDate > '1901-01-01' THEN p.DeadlineDate END AS DeadlineDate,
       p.Status, p.Print, la.ActionDate AS LastVActionDate, CASE WHEN la.Printed THEN NULL ELSE coalesce(la.TemplateName, p.PrintTemplateName) END::varchar AS TemplateName,
@@ -2140,7 +2140,7 @@ CREATE VIEW ProblemViewerRow AS
       LEFT JOIN Clients c ON c.ClientID = p.ClientID LEFT JOIN Groups g ON g.GroupID = p.GroupID
       LEFT JOIN Units u ON p.RefType = 3 AND u.UnitID = p.RefID LEFT JOIN CommonAreas ca ON p.RefType = 4 AND ca.CommonAreaID = p.RefID
       LEFT JOIN KBCategories k ON k.KBCatID = p.KBCatID LEFT JOIN KBItems i ON i.KBItemID = p.KBItemID
-      LEFT JOIN Employees e ON e.EmployeeID = p.InspectorID LEFT JOIN Employees a ON a.EmployeeID = p.AssignedTo LEFT JOIN Vendors v ON v.VendorID = p.VendorID
+      LEFT JOIN Employees e ON e.EmployeeID = p.InspectorID LEFT JOIN VendorContacts a ON a.VContactID = p.AssignedTo LEFT JOIN Vendors v ON v.VendorID = p.VendorID
       LEFT JOIN udfGetMaintCompanyInvoicedValue() iv ON iv.ProblemID = p.ProblemID
       LEFT JOIN LATERAL (SELECT x.* FROM ProblemActions x WHERE x.ProblemID = p.ProblemID AND NOT x.IsDeleted ORDER BY x.ActionDate DESC, x.PActionID DESC LIMIT 1) la ON true
   ) y;
@@ -2458,8 +2458,7 @@ BEGIN
   RETURN NEXT tsql_open('loadmaintcoworklogreport', 'SELECT ' || tsql_text(coalesce(nullif(p_Columns, ''), 'p.WorkOrderNumber'), true) || '
     FROM MaintenanceProblems p JOIN Clients c ON c.ClientID = p.ClientID LEFT JOIN Groups g ON g.GroupID = p.GroupID
       LEFT JOIN KBCategories kbc ON kbc.KBCatID = p.KBCatID LEFT JOIN KBItems kbi ON kbi.KBItemID = p.KBItemID
-      LEFT JOIN (SELECT e.EmployeeID AS VContactID, trim(coalesce(e.FirstName, '''') || '' '' || coalesce(e.LastName, '''')) AS Name FROM Employees e) vc
-        ON vc.VContactID = p.AssignedTo
+      LEFT JOIN VendorContacts vc ON vc.VContactID = p.AssignedTo
       LEFT JOIN Vendors v ON v.VendorID = p.VendorID
     WHERE NOT p.IsDeleted' || tsql_text(p_ClientIDs) || ' ORDER BY ' || CASE WHEN p_GroupBy <> '' THEN tsql_text(p_GroupBy) || ', ' ELSE '' END || 'p.ProblemDate, p.ProblemID');
 END $$;

@@ -65,4 +65,19 @@ Public Class Issue31LeftTests
                     End Using
                 End Sub)
     End Sub
+
+    ' Work Log (frmWorkLogOptions): the maintenance company's employees are offered, and the report
+    ' names the one each work order is assigned to.
+    <Fact>
+    Public Sub WorkLog_ListsTheMaintenanceCompanysEmployees()
+        Sta.Run(Sub()
+                    Using f As New frmWorkLogOptions()
+                        f.Show()
+                        Dim employees = CType(Member(f, "clstEmployees"), ControlsLib.TGCheckedListBox)
+                        Assert.Equal({"Omar Haddad", "Rosa Diaz"}, employees.Items.Cast(Of Object).Select(Function(i) i.ToString()).ToArray())
+                        Invoke(f, "btnNext_Click", Nothing, EventArgs.Empty)
+                        Assert.Matches("WO-1001[\s\S]*Omar Haddad[\s\S]*WO-1002[\s\S]*Rosa Diaz", ShownReport())
+                    End Using
+                End Sub)
+    End Sub
 End Class
