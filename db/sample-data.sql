@@ -974,7 +974,7 @@ WHERE DefinitionName = 'First Community Bank Lockbox';
 -- Issue 31, left points (helper h2). Maintenance-company employees (frmMaintenanceCompany, LoadMaintenanceCompanyEmployees,
 -- the Work Log): Greenway Landscaping works as the maintenance company's crew, with two staff at an hourly rate, each
 -- assigned one of the memorized work orders. The client contact report's End Date: Linda Park sits on the board until
--- 1/31/2027 and on the architectural committee until 6/30/2027.
+-- 1/31/2027 and on the architectural committee until 6/30/2027. Owner Accounts > Send Letter: the Welcome Letter's document.
 UPDATE Vendors SET MaintenanceCompany = true WHERE CompanyName = 'Greenway Landscaping';
 INSERT INTO VendorContacts (VendorID, Name, Title, Phone, Email, MaintenanceCompany, HourlyRate)
 SELECT v.VendorID, x.Name, 'Crew member', x.Phone, x.Email, true, x.Rate FROM Vendors v
@@ -988,3 +988,5 @@ INSERT INTO LinkContactToContactGroup (ContactGroupID, ContactID, Title, StartDa
 SELECT g.GroupID, cc.ClientContactID, 'Member', '2025-07-01', '2027-06-30', 0, 1 FROM ContactGroups g JOIN ClientContacts cc ON cc.ClientID = g.ClientID AND cc.Name = 'Linda Park'
 WHERE g.ClientID = 1 AND g.GroupName = 'Architectural Committee'
   AND NOT EXISTS (SELECT 1 FROM LinkContactToContactGroup l WHERE l.ContactGroupID = g.GroupID AND l.ContactID = cc.ClientContactID);
+UPDATE Templates SET FileName = 'Welcome Letter.rtf', DocBLOB = convert_to('{\rtf1\ansi\deff0{\fonttbl{\f0 Arial;}}\f0\fs22 Dear [OwnerName],\par\par Welcome to [UnitAddress] and to Willow Creek HOA.\par }', 'UTF8')
+WHERE Name = 'Welcome Letter';

@@ -48,9 +48,9 @@ Partial Public Class frmSendLetter2
                     al.Add(lr.EmailString)
                 ElseIf columnName = colType.Name Then
                     Select Case lr.RefType
-                        Case ObjectTypes.ClientCoreContact
+                        Case ObjectTypes.Contact
                             al.Add("Contact")
-                        Case ObjectTypes.ClientCoreClientContact
+                        Case ObjectTypes.ClientContact
                             al.Add("Client Contact")
                         Case ObjectTypes.Vendor
                             al.Add("Vendor")

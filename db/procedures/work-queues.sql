@@ -2205,8 +2205,9 @@ $$;
 
 -- ===== Templates (frmTemplatesCE, frmSelectTemplate, frmSendLetter2, frmProblem) =====
 
--- "EXEC LoadTemplatesForClient <usage (TemplateTypes; -1 all)>, <ClientID>" -> the templates of the usage the association may use (its
--- own and those for all), each with the association's default template of the usage (DefaultTemplate: its own before the one for all).
+-- "EXEC LoadTemplatesForClient <usage (TemplateTypes; -1 all)>, <ClientID>" -> the templates of the usage (a bit of their Usage) the
+-- association may use (its own and those for all), each with the association's default template of the usage (DefaultTemplate: its
+-- own before the one for all).
 CREATE OR REPLACE FUNCTION LoadTemplatesForClient(p_Usage integer, p_ClientID integer)
 RETURNS TABLE (TemplateID integer, Name varchar, Type integer, Filename varchar, Version timestamp, UseAsStage boolean, DefaultFollowUpDays integer,
   DefaultAssessFine boolean, DefaultFineAmount numeric, AssignType integer, DateCreated timestamp, CreatedBy integer, LastModified timestamp,
@@ -2219,7 +2220,8 @@ LANGUAGE sql STABLE AS $$
      WHERE d.ClientID IN (0, coalesce($2, 0)) AND NOT d.IsDeleted AND coalesce(x.Usage, x.UsageType) = coalesce(t.Usage, t.UsageType)
      ORDER BY (d.ClientID = coalesce($2, 0)) DESC, d.DefaultTemplateID DESC LIMIT 1)
   FROM TemplateRow t
-  WHERE NOT t.IsDeleted AND (coalesce($1, -1) = -1 OR coalesce(t.Usage, t.UsageType) = $1) AND coalesce(t.ClientID, 0) IN (0, coalesce($2, 0))
+  WHERE NOT t.IsDeleted AND (coalesce($1, -1) = -1 OR CASE WHEN t.Usage IS NULL THEN t.UsageType = $1 ELSE t.Usage & (1 << $1) <> 0 END)
+    AND coalesce(t.ClientID, 0) IN (0, coalesce($2, 0))
   ORDER BY t.Name
 $$;
 
@@ -2567,9 +2569,7 @@ $$;
 -- board member, 14 a vendor>) -> "TemplateID,Mail,Email|..." for each letter template in the mailing matrix, with the
 -- recipient's choice for that correspondence (its default where none is set); '' where no template is in the matrix.
 CREATE OR REPLACE FUNCTION GetMailMatrixSettingsForID(p_RefID integer, p_ObjectType integer) RETURNS text LANGUAGE sql STABLE AS $$
-  SELECT coalesce(string_agg(d.TemplateID || ',' || coalesce(m.Mail, (d.DefaultBitMask & 1) <> 0) || ',' || coalesce(m.Email, (d.DefaultBitMask & 2) <> 0), '|'
-                             ORDER BY d.TemplateID), '')
-  FROM MailingMatrixDefaults d
-    LEFT JOIN LoadMailingMatrixItems($1, CASE $2 WHEN 25 THEN 1 WHEN 14 THEN 2 ELSE 0 END) m ON lower(m.Correspondence) = lower(d.Correspondence)
-  WHERE coalesce(d.TemplateID, 0) > 0 AND coalesce(d.UserType, 0) = CASE $2 WHEN 25 THEN 1 WHEN 14 THEN 2 ELSE 0 END
+  SELECT coalesce(string_agg(i.TemplateID || ',' || m.Mail || ',' || m.Email, '|' ORDER BY i.TemplateID), '')
+  FROM MailingMatrixItems i JOIN LoadMailingMatrixItems($1, CASE $2 WHEN 25 THEN 1 WHEN 14 THEN 2 ELSE 0 END) m ON m.MailingMatrixID = i.MailingMatrixID
+  WHERE coalesce(i.TemplateID, 0) > 0
 $$;

@@ -80,4 +80,31 @@ Public Class Issue31LeftTests
                     End Using
                 End Sub)
     End Sub
+
+    ' A timer on the UI thread (it ticks in a dialog's loop too) that closes each dialog it finds open.
+    Private Shared Function CloseDialogsAsTheyCome() As Timer
+        Dim closer As New Timer With {.Interval = 200, .Enabled = True}
+        AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
+        Return closer
+    End Function
+
+    ' Owner Accounts > Send Letter (frmOwnerAccounts on the second home of Willow Creek HOA): the
+    ' letter form opens with the home's owner, a contact, as its recipient.
+    <Fact>
+    Public Sub SendLetter_OpensWithTheHomesOwner()
+        Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(New Common_Objects.Client(Caliber.Globals.DT.ConnectionString, Caliber.Globals.DT.URL, Caliber.Globals.DT.ConnectionType, 1) With {.ClientID = 1, .Name = "Willow Creek HOA"})
+        Caliber.Globals.gCore.CurrentUnit = New Common_Objects.Unit(2)
+        Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
+        Sta.Run(Sub()
+                    Using closer = CloseDialogsAsTheyCome(), f As New frmOwnerAccounts()
+                        Invoke(f, "LoadUnitAccounts")
+                        Invoke(f, "bbiSendLetter_ItemClick", Nothing, Nothing)
+                        Using letter = Application.OpenForms.OfType(Of frmSendLetter2)().Single()
+                            Dim owner = CType(Member(letter, "arRecipients"), IList).Cast(Of Common_Objects.SendLetterRecipient)().Single()
+                            Dim cells = CType(letter.GetType().GetMethod("GetDGVRArray", Any).Invoke(letter, {owner}), Object())
+                            Assert.Equal({"Ana Silva", "Contact", "$50.00"}, {cells(1), cells(7), cells(8)})
+                        End Using
+                    End Using
+                End Sub)
+    End Sub
 End Class
