@@ -975,6 +975,7 @@ WHERE DefinitionName = 'First Community Bank Lockbox';
 -- the Work Log): Greenway Landscaping works as the maintenance company's crew, with two staff at an hourly rate, each
 -- assigned one of the memorized work orders. The client contact report's End Date: Linda Park sits on the board until
 -- 1/31/2027 and on the architectural committee until 6/30/2027. Owner Accounts > Send Letter: the Welcome Letter's document.
+-- Alert History: two alerts of the past week the manager has handled, an ACH file generated and a message to all.
 UPDATE Vendors SET MaintenanceCompany = true WHERE CompanyName = 'Greenway Landscaping';
 INSERT INTO VendorContacts (VendorID, Name, Title, Phone, Email, MaintenanceCompany, HourlyRate)
 SELECT v.VendorID, x.Name, 'Crew member', x.Phone, x.Email, true, x.Rate FROM Vendors v
@@ -990,3 +991,7 @@ WHERE g.ClientID = 1 AND g.GroupName = 'Architectural Committee'
   AND NOT EXISTS (SELECT 1 FROM LinkContactToContactGroup l WHERE l.ContactGroupID = g.GroupID AND l.ContactID = cc.ClientContactID);
 UPDATE Templates SET FileName = 'Welcome Letter.rtf', DocBLOB = convert_to('{\rtf1\ansi\deff0{\fonttbl{\f0 Arial;}}\f0\fs22 Dear [OwnerName],\par\par Welcome to [UnitAddress] and to Willow Creek HOA.\par }', 'UTF8')
 WHERE Name = 'Welcome Letter';
+INSERT INTO Alerts (AlertType, AlertText, AlertDate, CreatedBy, ClientID)
+VALUES (5, 'ACH file generated for Willow Creek HOA', LOCALTIMESTAMP - interval '5 days', 1, 1), (0, 'The office closes at noon on Friday', LOCALTIMESTAMP - interval '2 days', 1, 0);
+INSERT INTO AlertLinks (AlertID, UserID, UserType, Handled, IsDisplayed, HandledDate)
+SELECT a.AlertID, 1, 0, true, true, a.AlertDate FROM Alerts a WHERE a.AlertText IN ('ACH file generated for Willow Creek HOA', 'The office closes at noon on Friday');

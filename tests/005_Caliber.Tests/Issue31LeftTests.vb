@@ -107,4 +107,26 @@ Public Class Issue31LeftTests
                     End Using
                 End Sub)
     End Sub
+
+    ' Alert History (frmAltHistory): the manager's alerts of the past three months are listed, each
+    ' with its kind, in the alerts and in the user's links to them.
+    <Fact>
+    Public Sub AlertHistory_ListsTheAlertsWithTheirKinds()
+        Dim er As String = "", home As String = IO.Path.Combine(IO.Path.GetTempPath(), "alert-tests-" & Guid.NewGuid().ToString("N"))
+        Dim oldHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        IO.Directory.CreateDirectory(home)
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", home)
+        Assert.True(New CaliberData.ConnectionSettings With {.ConnectionString = Caliber.Globals.DT.ConnectionString, .ConnectionType = AlmeVo.Enums.ConnectionTypes.DirectOnly}.Save(er), er)
+        Sta.Run(Sub()
+                    Using closer = CloseDialogsAsTheyCome(), f As New Alerts.frmAltHistory()
+                        f.Show()
+                        Dim ds = CType(Member(f, "mDS"), DataSet)
+                        For Each table In {"History", "History1"}
+                            Assert.Equal({"ACH File Generated", "Global Message"}, ds.Tables(table).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Type"))).OrderBy(Function(t) t).ToArray())
+                        Next
+                    End Using
+                End Sub)
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", oldHome)
+        IO.Directory.Delete(home, True)
+    End Sub
 End Class
