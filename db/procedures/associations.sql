@@ -1049,7 +1049,7 @@ $$;
 
 -- frmChangeOwnerWizard: the home's work orders (RefType 3 a home) as the maintenance viewer's load (LoadProblems) selects them
 -- with the filter values the wizard sends (the open, past due, monitored and service request ones), with their item,
--- status and notes.
+-- status as the wizard shows it (ActualStatus 0 open, 1 past due, 2 closed, 3 monitored, 4 a service request) and notes.
 CREATE OR REPLACE FUNCTION LoadProblemsCOW(RefType integer, RefID integer, p3 integer, p4 integer, p5 integer, p6 integer, p7 integer, p8 integer,
   p9 integer, p10 integer, p11 integer, p12 integer, p13 integer, p14 timestamp, p15 timestamp, p16 integer, p17 integer, p18 integer, p19 integer,
   p20 integer, p21 integer, p22 integer, UserID integer)
@@ -1060,7 +1060,8 @@ RETURNS TABLE (ProblemID integer, GroupID integer, ClientID integer, RefType int
 LANGUAGE sql STABLE AS $$
   SELECT m.ProblemID, m.GroupID, m.ClientID, m.RefType, m.RefID, m.LocX, m.LocY,
          CASE WHEN m.Latitude ~ '^-?[0-9]+(\.[0-9]+)?$' THEN m.Latitude::numeric END, CASE WHEN m.Longitude ~ '^-?[0-9]+(\.[0-9]+)?$' THEN m.Longitude::numeric END,
-         m.KBCatID, m.KBItemID, i.ItemName::varchar, m.ProblemDate, m.Status, m.Status, m.ProblemStatusID, m.Source, m.Print, m.VendorID,
+         m.KBCatID, m.KBItemID, i.ItemName::varchar, m.ProblemDate, m.Status,
+         array_position(ARRAY['Open', 'Past Due', 'Closed', 'Monitored', 'Service Request'], r.StatusText::text) - 1, m.ProblemStatusID, m.Source, m.Print, m.VendorID,
          m.WorkOrderNumber, m.Description, m.DeadlineDate, m.InspectorID, m.PrintTemplateID, r.AllNotes
   FROM LoadProblems($1, $2, $3, $4, $5, $6, $7, $8, $9, $10, $11, $12, $13, $14, $15, $16, $17, $18, $19, $20, $21, $22, $23, 1) r
     JOIN MaintenanceProblems m ON m.ProblemID = r.ProblemID LEFT JOIN KBItems i ON i.KBItemID = m.KBItemID

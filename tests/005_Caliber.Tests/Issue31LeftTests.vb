@@ -129,4 +129,20 @@ Public Class Issue31LeftTests
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", oldHome)
         IO.Directory.Delete(home, True)
     End Sub
+
+    ' Change of owner wizard, maintenance step (frmChangeOwnerWizard.LoadMaintenance) on the first
+    ' home: its open work order is listed past due with its item, and a closed one is left out.
+    <Fact>
+    Public Sub ChangeOwnerWizard_ListsTheHomesOpenWorkOrders()
+        Dim er As String = ""
+        Assert.True(Caliber.Globals.DT.ExecuteSQL("INSERT INTO MaintenanceProblems (WorkOrderNumber, ClientID, GroupID, RefType, RefID, KBCatID, KBItemID, ProblemDate, Status) " &
+                                                   "VALUES ('WO-0900', 1, 1, 3, 1, 1, 1, '2025-10-01', 1)", er), er)
+        Sta.Run(Sub()
+                    Using f As New frmChangeOwnerWizard(New Common_Objects.UnitAccount() With {.UnitID = 1}, New Common_Objects.Unit(1))
+                        Invoke(f, "LoadMaintenance")
+                        Dim rows = CType(Member(f, "dgOldMaintenance"), DataGridView).Rows.Cast(Of DataGridViewRow)()
+                        Assert.Equal({"WO-1001|Lawn not mowed|Past Due"}, rows.Select(Function(r) r.Cells(1).Value & "|" & r.Cells(2).Value & "|" & r.Cells(3).Value).ToArray())
+                    End Using
+                End Sub)
+    End Sub
 End Class
