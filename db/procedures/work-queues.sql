@@ -1255,8 +1255,8 @@ BEGIN
     SELECT s.* FROM ArcStepDetail s
     WHERE s.StageID = $1 AND NOT s.IsDeleted
       AND (s.ClientID = 0 OR s.ClientID = $2) AND (s.ArcItemID = 0 OR s.ArcItemID = $3)
-      AND NOT EXISTS (SELECT 1 FROM ArcStepOverrides o WHERE o.StepID = s.StepID AND NOT o.IsDeleted AND o.ClientID = $2 AND $2 <> 0
-        AND (o.ArcItemID = 0 OR o.ArcItemID = $3))
+      AND NOT EXISTS (SELECT 1 FROM ArcStepOverrides o WHERE o.StepID = s.StepID AND NOT o.IsDeleted
+        AND ((o.ClientID = $2 AND $2 <> 0 AND o.ArcItemID = 0) OR (o.ArcItemID = $3 AND $3 <> 0)))
     ORDER BY s.DisplayOrder, s.StepID' USING p_StageID, coalesce(p_ClientID, 0), coalesce(p_ArcItemID, 0);
   EXECUTE 'DECLARE loadarcsteps_types CURSOR WITH HOLD FOR
     SELECT l.StepID, l.ClientID, l.ArcTypeID FROM ArcStepTypeLinks l JOIN ArcSteps s ON s.StepID = l.StepID
@@ -1305,15 +1305,17 @@ LANGUAGE sql AS $$ DELETE FROM ArcStepTypeLinks WHERE StepID = $1 AND ClientID =
 CREATE OR REPLACE FUNCTION SaveArcAppliesToTypes(p_StepID integer, p_ClientID integer, p_TypeID integer) RETURNS void
 LANGUAGE sql AS $$ INSERT INTO ArcStepTypeLinks (StepID, ClientID, ArcTypeID) VALUES ($1, coalesce($2, 0), $3) $$;
 
--- ArcStep.SaveOverride: "[SaveArcStepOverride] @ID, @StepID, @ClientID, @ArcItemID, @IsDeleted, @UserID" leaves the shared
--- step out for the association (and request: ArcItemID); IsDeleted drops that again.
+-- ArcStep.SaveOverride: "[SaveArcStepOverride] @ID, @StepID, @ClientID, @ArcItemID, @IsDeleted, @UserID" leaves the step
+-- out for the association, or for one request (ArcItemID) whatever association the step is of. IsDeleted is the step's
+-- own flag: set where the step is removed from a request (frmArcActions) or a shared step deleted for the association,
+-- clear where the association's copy replaces it; the step is left out either way.
 CREATE OR REPLACE FUNCTION SaveArcStepOverride(p_ID integer, p_StepID integer, p_ClientID integer, p_ArcItemID integer, p_IsDeleted boolean,
   p_UserID integer) RETURNS void
 LANGUAGE plpgsql AS $$
 BEGIN
-  UPDATE ArcStepOverrides SET IsDeleted = coalesce(p_IsDeleted, false), ModifiedBy = p_UserID
+  UPDATE ArcStepOverrides SET IsDeleted = false, ModifiedBy = p_UserID
   WHERE StepID = p_StepID AND ClientID = p_ClientID AND ArcItemID = coalesce(p_ArcItemID, 0);
-  IF NOT FOUND AND NOT coalesce(p_IsDeleted, false) THEN
+  IF NOT FOUND THEN
     INSERT INTO ArcStepOverrides (StepID, ClientID, ArcItemID, ModifiedBy) VALUES (p_StepID, p_ClientID, coalesce(p_ArcItemID, 0), p_UserID);
   END IF;
 END $$;

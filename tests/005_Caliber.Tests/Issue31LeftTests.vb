@@ -145,4 +145,21 @@ Public Class Issue31LeftTests
                     End Using
                 End Sub)
     End Sub
+
+    ' A shared step of the architectural process removed from one request (ArcStep.SaveOverride, as
+    ' frmArcActions flags it deleted and the request's processing saves it): that request's stage no
+    ' longer lists it, the other request's stage still does.
+    <Fact>
+    Public Sub ArcStepRemovedFromARequest_IsLeftOutOfThatRequestAlone()
+        Dim er As String = ""
+        Dim stp As New ArcClasses.ArcStep(1, 0) With {.StepText = "Site visit"}
+        Assert.True(stp.Save(0, er), er)
+        stp.IsDeleted = True
+        stp.ArcItemOverride = True
+        stp.ArcItemID = 2
+        Assert.True(stp.SaveOverride(er), er)
+        Dim stepsOf = Function(request As Integer) New ArcClasses.ArchitecturalStage(1, request, 0) With {.StageID = 1}.Steps.Select(Function(x) x.StepText).ToArray()
+        Assert.Empty(stepsOf(2))
+        Assert.Equal({"Site visit"}, stepsOf(1))
+    End Sub
 End Class
