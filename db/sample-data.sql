@@ -976,6 +976,7 @@ WHERE DefinitionName = 'First Community Bank Lockbox';
 -- assigned one of the memorized work orders. The client contact report's End Date: Linda Park sits on the board until
 -- 1/31/2027 and on the architectural committee until 6/30/2027. Owner Accounts > Send Letter: the Welcome Letter's document.
 -- Alert History: two alerts of the past week the manager has handled, an ACH file generated and a message to all.
+-- Architectural review (the process for fence requests): its committee stage's two steps for all associations, the committee's to take.
 UPDATE Vendors SET MaintenanceCompany = true WHERE CompanyName = 'Greenway Landscaping';
 INSERT INTO VendorContacts (VendorID, Name, Title, Phone, Email, MaintenanceCompany, HourlyRate)
 SELECT v.VendorID, x.Name, 'Crew member', x.Phone, x.Email, true, x.Rate FROM Vendors v
@@ -995,3 +996,7 @@ INSERT INTO Alerts (AlertType, AlertText, AlertDate, CreatedBy, ClientID)
 VALUES (5, 'ACH file generated for Willow Creek HOA', LOCALTIMESTAMP - interval '5 days', 1, 1), (0, 'The office closes at noon on Friday', LOCALTIMESTAMP - interval '2 days', 1, 0);
 INSERT INTO AlertLinks (AlertID, UserID, UserType, Handled, IsDisplayed, HandledDate)
 SELECT a.AlertID, 1, 0, true, true, a.AlertDate FROM Alerts a WHERE a.AlertText IN ('ACH file generated for Willow Creek HOA', 'The office closes at noon on Friday');
+INSERT INTO ArcSteps (ClientID, StageID, StepType, StepText, DisplayOrder, ResponsibleParty, AppliesToAll)
+SELECT 0, s.ID, 0, x.t, x.o, 0, true FROM ArchitecturalStages s, (VALUES ('Application received', 1), ('Site visit', 2)) x(t, o) WHERE s.StageCode = 'REV';
+INSERT INTO ArcProcessTypeLinks (ProcessID, TypeID) SELECT p.ProcessID, t.ID FROM NotificationProcesses p, ArchitecturalTypes t
+WHERE p.ProcessName = 'Architectural review' AND t.ArchitecturalType = 'Fence';
