@@ -146,20 +146,19 @@ Public Class Issue31LeftTests
                 End Sub)
     End Sub
 
-    ' A shared step of the architectural process removed from one request (ArcStep.SaveOverride, as
-    ' frmArcActions flags it deleted and the request's processing saves it): that request's stage no
+    ' A step of the committee stage, for all associations, removed from one request (ArcStep.SaveOverride,
+    ' as frmArcActions flags it deleted and the request's processing saves it): that request's stage no
     ' longer lists it, the other request's stage still does.
     <Fact>
     Public Sub ArcStepRemovedFromARequest_IsLeftOutOfThatRequestAlone()
         Dim er As String = ""
-        Dim stp As New ArcClasses.ArcStep(1, 0) With {.StepText = "Site visit"}
-        Assert.True(stp.Save(0, er), er)
+        Dim stepsOf = Function(request As Integer) New ArcClasses.ArchitecturalStage(1, request, 0) With {.StageID = 1}.Steps
+        Dim stp = stepsOf(2).Single(Function(x) x.StepText = "Site visit")
         stp.IsDeleted = True
         stp.ArcItemOverride = True
         stp.ArcItemID = 2
         Assert.True(stp.SaveOverride(er), er)
-        Dim stepsOf = Function(request As Integer) New ArcClasses.ArchitecturalStage(1, request, 0) With {.StageID = 1}.Steps.Select(Function(x) x.StepText).ToArray()
-        Assert.Empty(stepsOf(2))
-        Assert.Equal({"Site visit"}, stepsOf(1))
+        Assert.Equal({"Application received"}, stepsOf(2).Select(Function(x) x.StepText).ToArray())
+        Assert.Equal({"Application received", "Site visit"}, stepsOf(1).Select(Function(x) x.StepText).ToArray())
     End Sub
 End Class
