@@ -974,7 +974,8 @@ WHERE DefinitionName = 'First Community Bank Lockbox';
 -- Issue 31, left points (helper h2). Maintenance-company employees (frmMaintenanceCompany, LoadMaintenanceCompanyEmployees,
 -- the Work Log): Greenway Landscaping works as the maintenance company's crew, with two staff at an hourly rate, each
 -- assigned one of the memorized work orders. The client contact report's End Date: Linda Park sits on the board until
--- 1/31/2027 and on the architectural committee until 6/30/2027. Owner Accounts > Send Letter: the Welcome Letter's document.
+-- 1/31/2027 and on the architectural committee until 6/30/2027. Owner Accounts > Send Letter: the Welcome Letter's document, and
+-- James Carter and Ana Silva get their mail at their Willow Creek homes.
 -- Alert History: two alerts of the past week the manager has handled, an ACH file generated and a message to all.
 -- Architectural review (the process for fence requests): its committee stage's two steps for all associations, the committee's to take.
 UPDATE Vendors SET MaintenanceCompany = true WHERE CompanyName = 'Greenway Landscaping';
@@ -1000,3 +1001,5 @@ INSERT INTO ArcSteps (ClientID, StageID, StepType, StepText, DisplayOrder, Respo
 SELECT 0, s.ID, 0, x.t, x.o, 0, true FROM ArchitecturalStages s, (VALUES ('Application received', 1), ('Site visit', 2)) x(t, o) WHERE s.StageCode = 'REV';
 INSERT INTO ArcProcessTypeLinks (ProcessID, TypeID) SELECT p.ProcessID, t.ID FROM NotificationProcesses p, ArchitecturalTypes t
 WHERE p.ProcessName = 'Architectural review' AND t.ArchitecturalType = 'Fence';
+UPDATE Contacts c SET Address1 = u.Address1, City = u.City, State = u.State, ZipCode = u.ZipCode
+FROM Units u WHERE u.Address1 = CASE c.DisplayName WHEN 'James Carter' THEN '12 Willow Ln' WHEN 'Ana Silva' THEN '14 Willow Ln' END;
