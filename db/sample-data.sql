@@ -989,3 +989,35 @@ SELECT a.ClientID, a.AccountID, (SELECT min(k.CostCenterID) FROM CostCenters k W
        '2026-03-02', x.Memo, 1
 FROM (VALUES ('GREEN', 1, 450.00, 'March grounds maintenance'), ('SPARK', 2, 275.00, 'Lobby lighting repair')) AS x(Code, ClientID, Amount, Memo)
 JOIN Vendors v ON v.VendorCode = x.Code JOIN Accounts a ON a.ClientID = x.ClientID AND a.AccountName = 'Operating Cash';
+-- Issue 31, left points (helper h2). Maintenance-company employees (frmMaintenanceCompany, LoadMaintenanceCompanyEmployees,
+-- the Work Log): Greenway Landscaping works as the maintenance company's crew, with two staff at an hourly rate, each
+-- assigned one of the memorized work orders. The client contact report's End Date: Linda Park sits on the board until
+-- 1/31/2027 and on the architectural committee until 6/30/2027. Owner Accounts > Send Letter: the Welcome Letter's document, and
+-- James Carter and Ana Silva get their mail at their Willow Creek homes.
+-- Alert History: two alerts of the past week the manager has handled, an ACH file generated and a message to all.
+-- Architectural review (the process for fence requests): its committee stage's two steps for all associations, the committee's to take.
+UPDATE Vendors SET MaintenanceCompany = true WHERE CompanyName = 'Greenway Landscaping';
+INSERT INTO VendorContacts (VendorID, Name, Title, Phone, Email, MaintenanceCompany, HourlyRate)
+SELECT v.VendorID, x.Name, 'Crew member', x.Phone, x.Email, true, x.Rate FROM Vendors v
+  CROSS JOIN (VALUES ('Omar Haddad', '555-0402', 'omar@greenway.example.com', 45), ('Rosa Diaz', '555-0403', 'rosa@greenway.example.com', 38)) x(Name, Phone, Email, Rate)
+WHERE v.CompanyName = 'Greenway Landscaping' AND NOT EXISTS (SELECT 1 FROM VendorContacts c WHERE c.VendorID = v.VendorID AND c.Name = x.Name);
+UPDATE MaintenanceProblems p SET AssignedTo = c.VContactID FROM VendorContacts c
+WHERE c.Name = CASE p.WorkOrderNumber WHEN 'WO-1001' THEN 'Omar Haddad' WHEN 'WO-1002' THEN 'Rosa Diaz' END;
+UPDATE LinkContactToContactGroup l SET EndDate = '2027-01-31' FROM ClientContacts cc
+WHERE cc.ClientContactID = l.ContactID AND cc.Name = 'Linda Park' AND l.Title = 'President';
+INSERT INTO LinkContactToContactGroup (ContactGroupID, ContactID, Title, StartDate, EndDate, ContactType, CreatedBy)
+SELECT g.GroupID, cc.ClientContactID, 'Member', '2025-07-01', '2027-06-30', 0, 1 FROM ContactGroups g JOIN ClientContacts cc ON cc.ClientID = g.ClientID AND cc.Name = 'Linda Park'
+WHERE g.ClientID = 1 AND g.GroupName = 'Architectural Committee'
+  AND NOT EXISTS (SELECT 1 FROM LinkContactToContactGroup l WHERE l.ContactGroupID = g.GroupID AND l.ContactID = cc.ClientContactID);
+UPDATE Templates SET FileName = 'Welcome Letter.rtf', DocBLOB = convert_to('{\rtf1\ansi\deff0{\fonttbl{\f0 Arial;}}\f0\fs22 Dear [OwnerName],\par\par Welcome to [UnitAddress] and to Willow Creek HOA.\par }', 'UTF8')
+WHERE Name = 'Welcome Letter';
+INSERT INTO Alerts (AlertType, AlertText, AlertDate, CreatedBy, ClientID)
+VALUES (5, 'ACH file generated for Willow Creek HOA', LOCALTIMESTAMP - interval '5 days', 1, 1), (0, 'The office closes at noon on Friday', LOCALTIMESTAMP - interval '2 days', 1, 0);
+INSERT INTO AlertLinks (AlertID, UserID, UserType, Handled, IsDisplayed, HandledDate)
+SELECT a.AlertID, 1, 0, true, true, a.AlertDate FROM Alerts a WHERE a.AlertText IN ('ACH file generated for Willow Creek HOA', 'The office closes at noon on Friday');
+INSERT INTO ArcSteps (ClientID, StageID, StepType, StepText, DisplayOrder, ResponsibleParty, AppliesToAll)
+SELECT 0, s.ID, 0, x.t, x.o, 0, true FROM ArchitecturalStages s, (VALUES ('Application received', 1), ('Site visit', 2)) x(t, o) WHERE s.StageCode = 'REV';
+INSERT INTO ArcProcessTypeLinks (ProcessID, TypeID) SELECT p.ProcessID, t.ID FROM NotificationProcesses p, ArchitecturalTypes t
+WHERE p.ProcessName = 'Architectural review' AND t.ArchitecturalType = 'Fence';
+UPDATE Contacts c SET Address1 = u.Address1, City = u.City, State = u.State, ZipCode = u.ZipCode
+FROM Units u WHERE u.Address1 = CASE c.DisplayName WHEN 'James Carter' THEN '12 Willow Ln' WHEN 'Ana Silva' THEN '14 Willow Ln' END;

@@ -1255,8 +1255,8 @@ BEGIN
     SELECT s.* FROM ArcStepDetail s
     WHERE s.StageID = $1 AND NOT s.IsDeleted
       AND (s.ClientID = 0 OR s.ClientID = $2) AND (s.ArcItemID = 0 OR s.ArcItemID = $3)
-      AND NOT EXISTS (SELECT 1 FROM ArcStepOverrides o WHERE o.StepID = s.StepID AND NOT o.IsDeleted AND o.ClientID = $2 AND $2 <> 0
-        AND (o.ArcItemID = 0 OR o.ArcItemID = $3))
+      AND NOT EXISTS (SELECT 1 FROM ArcStepOverrides o WHERE o.StepID = s.StepID AND NOT o.IsDeleted
+        AND ((o.ClientID = $2 AND $2 <> 0 AND o.ArcItemID = 0) OR (o.ArcItemID = $3 AND $3 <> 0)))
     ORDER BY s.DisplayOrder, s.StepID' USING p_StageID, coalesce(p_ClientID, 0), coalesce(p_ArcItemID, 0);
   EXECUTE 'DECLARE loadarcsteps_types CURSOR WITH HOLD FOR
     SELECT l.StepID, l.ClientID, l.ArcTypeID FROM ArcStepTypeLinks l JOIN ArcSteps s ON s.StepID = l.StepID
@@ -1305,15 +1305,17 @@ LANGUAGE sql AS $$ DELETE FROM ArcStepTypeLinks WHERE StepID = $1 AND ClientID =
 CREATE OR REPLACE FUNCTION SaveArcAppliesToTypes(p_StepID integer, p_ClientID integer, p_TypeID integer) RETURNS void
 LANGUAGE sql AS $$ INSERT INTO ArcStepTypeLinks (StepID, ClientID, ArcTypeID) VALUES ($1, coalesce($2, 0), $3) $$;
 
--- ArcStep.SaveOverride: "[SaveArcStepOverride] @ID, @StepID, @ClientID, @ArcItemID, @IsDeleted, @UserID" leaves the shared
--- step out for the association (and request: ArcItemID); IsDeleted drops that again.
+-- ArcStep.SaveOverride: "[SaveArcStepOverride] @ID, @StepID, @ClientID, @ArcItemID, @IsDeleted, @UserID" leaves the step
+-- out for the association, or for one request (ArcItemID) whatever association the step is of. IsDeleted is the step's
+-- own flag: set where the step is removed from a request (frmArcActions) or a shared step deleted for the association,
+-- clear where the association's copy replaces it; the step is left out either way.
 CREATE OR REPLACE FUNCTION SaveArcStepOverride(p_ID integer, p_StepID integer, p_ClientID integer, p_ArcItemID integer, p_IsDeleted boolean,
   p_UserID integer) RETURNS void
 LANGUAGE plpgsql AS $$
 BEGIN
-  UPDATE ArcStepOverrides SET IsDeleted = coalesce(p_IsDeleted, false), ModifiedBy = p_UserID
+  UPDATE ArcStepOverrides SET IsDeleted = false, ModifiedBy = p_UserID
   WHERE StepID = p_StepID AND ClientID = p_ClientID AND ArcItemID = coalesce(p_ArcItemID, 0);
-  IF NOT FOUND AND NOT coalesce(p_IsDeleted, false) THEN
+  IF NOT FOUND THEN
     INSERT INTO ArcStepOverrides (StepID, ClientID, ArcItemID, ModifiedBy) VALUES (p_StepID, p_ClientID, coalesce(p_ArcItemID, 0), p_UserID);
   END IF;
 END $$;
@@ -2127,7 +2129,7 @@ CREATE VIEW ProblemViewerRow AS
        WHERE p.RefType = 3 AND ua.UnitID = p.RefID AND NOT ua.IsDeleted ORDER BY ua.IsCurrent DESC, l.IsPrimary DESC LIMIT 1) AS DisplayName,
       p.KBCatID, k.CategoryName::varchar AS CategoryName, p.KBItemID, i.ItemName::varchar AS ItemName, k.CategoryName::varchar AS MaintenanceType,
       p.InspectorID, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, ''))::varchar AS Inspector, p.VendorID,
-      coalesce(v.CompanyName, v.VendorName)::varchar AS Vendor, p.AssignedTo, trim(coalesce(a.FirstName, '') || ' ' || coalesce(a.LastName, ''))::varchar AS AssignedToName,
+      coalesce(v.CompanyName, v.VendorName)::varchar AS Vendor, p.AssignedTo, a.Name::varchar AS AssignedToName,
       p.RequestedBy, p.RequestedBy::varchar AS colRequestedByString, p.Description, p.ProblemDate, p.ProblemDate AS ViolationDate,
       CASE WHEN p.DeadlineDate > '1901-01-01' THEN p.DeadlineDate END AS DeadlineDate,
       p.Status, p.Print, la.ActionDate AS LastVActionDate, CASE WHEN la.Printed THEN NULL ELSE coalesce(la.TemplateName, p.PrintTemplateName) END::varchar AS TemplateName,
@@ -2143,7 +2145,7 @@ CREATE VIEW ProblemViewerRow AS
       LEFT JOIN Clients c ON c.ClientID = p.ClientID LEFT JOIN Groups g ON g.GroupID = p.GroupID
       LEFT JOIN Units u ON p.RefType = 3 AND u.UnitID = p.RefID LEFT JOIN CommonAreas ca ON p.RefType = 4 AND ca.CommonAreaID = p.RefID
       LEFT JOIN KBCategories k ON k.KBCatID = p.KBCatID LEFT JOIN KBItems i ON i.KBItemID = p.KBItemID
-      LEFT JOIN Employees e ON e.EmployeeID = p.InspectorID LEFT JOIN Employees a ON a.EmployeeID = p.AssignedTo LEFT JOIN Vendors v ON v.VendorID = p.VendorID
+      LEFT JOIN Employees e ON e.EmployeeID = p.InspectorID LEFT JOIN VendorContacts a ON a.VContactID = p.AssignedTo LEFT JOIN Vendors v ON v.VendorID = p.VendorID
       LEFT JOIN udfGetMaintCompanyInvoicedValue() iv ON iv.ProblemID = p.ProblemID
       LEFT JOIN LATERAL (SELECT x.* FROM ProblemActions x WHERE x.ProblemID = p.ProblemID AND NOT x.IsDeleted ORDER BY x.ActionDate DESC, x.PActionID DESC LIMIT 1) la ON true
   ) y;
@@ -2208,8 +2210,9 @@ $$;
 
 -- ===== Templates (frmTemplatesCE, frmSelectTemplate, frmSendLetter2, frmProblem) =====
 
--- "EXEC LoadTemplatesForClient <usage (TemplateTypes; -1 all)>, <ClientID>" -> the templates of the usage the association may use (its
--- own and those for all), each with the association's default template of the usage (DefaultTemplate: its own before the one for all).
+-- "EXEC LoadTemplatesForClient <usage (TemplateTypes; -1 all)>, <ClientID>" -> the templates of the usage (a bit of their Usage) the
+-- association may use (its own and those for all), each with the association's default template of the usage (DefaultTemplate: its
+-- own before the one for all).
 CREATE OR REPLACE FUNCTION LoadTemplatesForClient(p_Usage integer, p_ClientID integer)
 RETURNS TABLE (TemplateID integer, Name varchar, Type integer, Filename varchar, Version timestamp, UseAsStage boolean, DefaultFollowUpDays integer,
   DefaultAssessFine boolean, DefaultFineAmount numeric, AssignType integer, DateCreated timestamp, CreatedBy integer, LastModified timestamp,
@@ -2222,7 +2225,8 @@ LANGUAGE sql STABLE AS $$
      WHERE d.ClientID IN (0, coalesce($2, 0)) AND NOT d.IsDeleted AND coalesce(x.Usage, x.UsageType) = coalesce(t.Usage, t.UsageType)
      ORDER BY (d.ClientID = coalesce($2, 0)) DESC, d.DefaultTemplateID DESC LIMIT 1)
   FROM TemplateRow t
-  WHERE NOT t.IsDeleted AND (coalesce($1, -1) = -1 OR coalesce(t.Usage, t.UsageType) = $1) AND coalesce(t.ClientID, 0) IN (0, coalesce($2, 0))
+  WHERE NOT t.IsDeleted AND (coalesce($1, -1) = -1 OR CASE WHEN t.Usage IS NULL THEN t.UsageType = $1 ELSE t.Usage & (1 << $1) <> 0 END)
+    AND coalesce(t.ClientID, 0) IN (0, coalesce($2, 0))
   ORDER BY t.Name
 $$;
 
@@ -2461,8 +2465,7 @@ BEGIN
   RETURN NEXT tsql_open('loadmaintcoworklogreport', 'SELECT ' || tsql_text(coalesce(nullif(p_Columns, ''), 'p.WorkOrderNumber'), true) || '
     FROM MaintenanceProblems p JOIN Clients c ON c.ClientID = p.ClientID LEFT JOIN Groups g ON g.GroupID = p.GroupID
       LEFT JOIN KBCategories kbc ON kbc.KBCatID = p.KBCatID LEFT JOIN KBItems kbi ON kbi.KBItemID = p.KBItemID
-      LEFT JOIN (SELECT e.EmployeeID AS VContactID, trim(coalesce(e.FirstName, '''') || '' '' || coalesce(e.LastName, '''')) AS Name FROM Employees e) vc
-        ON vc.VContactID = p.AssignedTo
+      LEFT JOIN VendorContacts vc ON vc.VContactID = p.AssignedTo
       LEFT JOIN Vendors v ON v.VendorID = p.VendorID
     WHERE NOT p.IsDeleted' || tsql_text(p_ClientIDs) || ' ORDER BY ' || CASE WHEN p_GroupBy <> '' THEN tsql_text(p_GroupBy) || ', ' ELSE '' END || 'p.ProblemDate, p.ProblemID');
 END $$;
@@ -2571,11 +2574,9 @@ $$;
 -- board member, 14 a vendor>) -> "TemplateID,Mail,Email|..." for each letter template in the mailing matrix, with the
 -- recipient's choice for that correspondence (its default where none is set); '' where no template is in the matrix.
 CREATE OR REPLACE FUNCTION GetMailMatrixSettingsForID(p_RefID integer, p_ObjectType integer) RETURNS text LANGUAGE sql STABLE AS $$
-  SELECT coalesce(string_agg(d.TemplateID || ',' || coalesce(m.Mail, (d.DefaultBitMask & 1) <> 0) || ',' || coalesce(m.Email, (d.DefaultBitMask & 2) <> 0), '|'
-                             ORDER BY d.TemplateID), '')
-  FROM MailingMatrixDefaults d
-    LEFT JOIN LoadMailingMatrixItems($1, CASE $2 WHEN 25 THEN 1 WHEN 14 THEN 2 ELSE 0 END) m ON lower(m.Correspondence) = lower(d.Correspondence)
-  WHERE coalesce(d.TemplateID, 0) > 0 AND coalesce(d.UserType, 0) = CASE $2 WHEN 25 THEN 1 WHEN 14 THEN 2 ELSE 0 END
+  SELECT coalesce(string_agg(i.TemplateID || ',' || m.Mail || ',' || m.Email, '|' ORDER BY i.TemplateID), '')
+  FROM MailingMatrixItems i JOIN LoadMailingMatrixItems($1, CASE $2 WHEN 25 THEN 1 WHEN 14 THEN 2 ELSE 0 END) m ON m.MailingMatrixID = i.MailingMatrixID
+  WHERE coalesce(i.TemplateID, 0) > 0
 $$;
 
 -- frmDXViolationViewer / frmDXMaintenanceViewer (Run Bulk Print): "[GetViolationBatchPrintOverrides]" -> two cursors, as
