@@ -970,3 +970,7 @@ UPDATE ImportDefinitions SET DefinitionBlob = convert_to(replace(replace(replace
   '<Transforms><Transform><TransformType>1</TransformType><Delimiter>,</Delimiter><SectionCount>5</SectionCount><UseSectionNumber>1</UseSectionNumber>' ||
   '<SourceColName>Data</SourceColName><DestColName>PostingCode</DestColName></Transform></Transforms></Column>'), 'UTF8')
 WHERE DefinitionName = 'First Community Bank Lockbox';
+
+-- Check of issue 32 (h8): the administrator Maria Lopez works in every association (All Data), so the pickers that offer
+-- the user's associations (udfGetAssignedClients: the interest run's client selection, the alert engine) list them.
+UPDATE Employees SET AllData = true WHERE Email = 'maria.lopez@example.com';

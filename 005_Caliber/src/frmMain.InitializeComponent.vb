@@ -232,6 +232,7 @@ Partial Class frmMain
         Me.TaskAgentBarButtonItem = New DevExpress.XtraBars.BarButtonItem()
         Me.bwInterestErrorReport = New System.ComponentModel.BackgroundWorker()
         Me.bwInterest = New System.ComponentModel.BackgroundWorker()
+        Me.bwPostInterest = New System.ComponentModel.BackgroundWorker()
         Me.ToolsPopupChildMenu = New DevExpress.XtraBars.PopupMenu(Me.components)
         Me.mniChangePassword = New DJBarButtonItem()
         Me.ConnectionSettingsToolStripMenuItem = New DJBarButtonItem()

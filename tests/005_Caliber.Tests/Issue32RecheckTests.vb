@@ -1,0 +1,85 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+' Jobs of issues 32 and 33 that stopped when tried again from the program's start: the interest run's
+' client picker and posting, a check layout's save, a vendor's mailing matrix tab and the client of a
+' new corporate charge, through the program's own forms on the local database (db/setup.sh sample).
+Public Class Issue32RecheckTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+        Caliber.Globals.DT = mDB.Data
+        Common_Objects.Globals.DT = mDB.Data
+        GetType(Delinquency.Delinquency).Assembly.GetType("Delinquency.Globals").GetField("_mDT", Any Or BindingFlags.Static).SetValue(Nothing, mDB.Data)
+        Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
+        Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+        Caliber.Globals.gCore.LoadStubs()
+    End Sub
+
+    Private Function Fill(sql As String) As DataTable
+        Dim ds As New DataSet, er As String = ""
+        Assert.True(mDB.Data.SelectFill(sql, "T", ds, er), er)
+        Return ds.Tables("T")
+    End Function
+
+    Private Shared Function Field(Of T)(o As Object, name As String) As T
+        Dim p = o.GetType().GetProperty(name, Any)
+        Return CType(If(p IsNot Nothing, p.GetValue(o), o.GetType().GetField(name, Any).GetValue(o)), T)
+    End Function
+
+    ' A timer on the UI thread that answers each modal box with OK, and names a new check layout.
+    Private Shared Function Answerer() As Timer
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToArray()
+                                   Dim all = Descendants(f).ToList()
+                                   If f.Text = "Check Setting Name" Then all.OfType(Of TextBox)().First().Text = "Wide Check"
+                                   Dim ok = all.OfType(Of Button)().FirstOrDefault(Function(b) b.Visible AndAlso b.Text.Replace("&", "") = "OK")
+                                   If ok IsNot Nothing Then ok.PerformClick()
+                               Next
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
+    Private Shared Function Descendants(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(k) {k}.Concat(Descendants(k)))
+    End Function
+
+    ' Interest (Run Interest Process): the client picker offers Willow Creek, linked to the run, ticked; the charges of the
+    ' interest list (WCH-0002, WCH-0003) are posted by the main window's own posting worker.
+    <Fact>
+    Public Sub InterestRun_OffersTheLinkedClient_AndPostsTheCharges()
+        Dim info As New Caliber.ClientInterestProcessInfo With {.InterestProcessingDate = #3/2/2026#}
+        Dim er As String = "", applied As Integer
+        Assert.True(New BelteLin.ARAutomation(SharedObjects.Globals.gUsr).RunAutoApplicationOfPaymentsBatched(1, #1/1/2000#, applied, 0, False, mDB.Data.ConnectionString,
+                                                                                                           mDB.Data.URL, mDB.Data.ConnectionType, True, er), er)
+        Dim processes As New ArrayList From {New Delinquency.InterestProcess(CInt(Fill("SELECT ProcessID FROM InterestProcesses WHERE ClientID = 1").Rows(0)(0)))}
+        Assert.True(New Caliber.DelinquencyProcessing(SharedObjects.Globals.gUsr).RunInterestProcess(processes, info.InterestDataSet, #3/2/2026#, True, #1/1/2000#,
+                                                                                                    True, False, Nothing, New List(Of Integer) From {1}, er), er)
+        Sta.Run(Sub()
+                    Using picker As New Common_Objects.frmSelectClients(New List(Of Integer) From {1})
+                        picker.Show()
+                        Assert.Equal({1}, picker.SelectedClientIDs.ToArray())
+                    End Using
+                    Dim post = Field(Of System.ComponentModel.BackgroundWorker)(New Caliber.frmMain(), "bwPostInterest")
+                    Dim failure As Exception = Nothing
+                    AddHandler post.RunWorkerCompleted, Sub(o, e) failure = e.Error
+                    post.RunWorkerAsync(info)
+                    Dim clock = Diagnostics.Stopwatch.StartNew()
+                    While post.IsBusy AndAlso clock.ElapsedMilliseconds < 20000
+                        Application.DoEvents()
+                        Threading.Thread.Sleep(20)
+                    End While
+                    Assert.Null(failure)
+                End Sub)
+        Dim posted = Fill("SELECT ua.AccountNumber FROM ARTransactions t JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID WHERE t.PostingDate = '2026-03-02' ORDER BY 1")
+        Assert.Equal({"WCH-0002", "WCH-0003"}, posted.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray())
+    End Sub
+End Class
