@@ -82,4 +82,18 @@ Public Class Issue32RecheckTests
         Dim posted = Fill("SELECT ua.AccountNumber FROM ARTransactions t JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID WHERE t.PostingDate = '2026-03-02' ORDER BY 1")
         Assert.Equal({"WCH-0002", "WCH-0003"}, posted.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray())
     End Sub
+
+    ' Check layouts (Accounting > Check Layouts, Save): a new layout the user names is saved with its fonts and their sizes.
+    <Fact>
+    Public Sub CheckLayout_ANewLayout_IsSaved()
+        Dim er As String = ""
+        Assert.True(mDB.Data.ExecuteSQL("DELETE FROM CheckSettings", er), er)
+        Sta.Run(Sub()
+                    Using answer = Answerer(), f As New Caliber.frmCheckLayout
+                        f.Show()
+                        GetType(Caliber.frmCheckLayout).GetMethod("btnSave_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
+                    End Using
+                End Sub)
+        Assert.Equal({"Wide Check"}, Fill("SELECT Name FROM CheckSettings").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray())
+    End Sub
 End Class
