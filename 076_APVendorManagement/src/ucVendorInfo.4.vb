@@ -19,7 +19,7 @@ Partial Public Class ucVendorInfo
             Dim ds As New DataSet
             Dim strMsg As String = ""
             Dim strSql As String = ""
-            strSql = "EXEC LoadMailingMatrixItems " & xNullFunctions.iNull(curVendor.VendorID, 1, True) & ", 1"
+            strSql = "EXEC LoadMailingMatrixItems " & xNullFunctions.iNull(curVendor.VendorID, 1, True) & ", " & CInt(CommonClasses.MailingMatrixItem.UserTypes.Vendor)
             DT.SelectFill(strSql, "MMC", ds, strMsg)
 
             'set "readonly" properties based on whether or not the user has all perms

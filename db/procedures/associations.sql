@@ -369,8 +369,8 @@ $$;
 -- ucDXContact / ucVendorInfo: each kind of correspondence with the contact's (vendor's) choice
 -- of mail and email, or the defaults where none is set (IsSet false).
 CREATE OR REPLACE FUNCTION LoadMailingMatrixItems(RefID integer, UserType integer)
-RETURNS TABLE (MailingMatrixID integer, Correspondence varchar, Mail boolean, Email boolean, EnabledBitMask integer, DefaultBitMask integer,
-               UserType integer, RefID integer, IsSet boolean)
+RETURNS TABLE ("MailingMatrixID" integer, "Correspondence" varchar, "Mail" boolean, "Email" boolean, "EnabledBitMask" integer,
+               "DefaultBitMask" integer, "UserType" integer, "RefID" integer, "IsSet" boolean)
 LANGUAGE sql STABLE AS $$
   SELECT i.MailingMatrixID, i.Correspondence, COALESCE(s.Mail, (i.DefaultBitMask & 1) <> 0), COALESCE(s.Email, (i.DefaultBitMask & 2) <> 0),
          i.EnabledBitMask, i.DefaultBitMask, $2, $1, s.ID IS NOT NULL
@@ -384,8 +384,8 @@ $$;
 CREATE OR REPLACE FUNCTION GetMailingMatrixItemForUser(Correspondence varchar, UserType integer, RefID integer)
 RETURNS TABLE (MailingMatrixID integer, IsSet boolean, Mail boolean, Email boolean)
 LANGUAGE sql STABLE AS $$
-  SELECT m.MailingMatrixID, m.IsSet, m.Mail, m.Email FROM MailingMatrixItems i
-  JOIN LoadMailingMatrixItems($3, $2) m ON m.MailingMatrixID = i.MailingMatrixID
+  SELECT m."MailingMatrixID", m."IsSet", m."Mail", m."Email" FROM MailingMatrixItems i
+  JOIN LoadMailingMatrixItems($3, $2) m ON m."MailingMatrixID" = i.MailingMatrixID
   WHERE lower(i.Correspondence) = lower($1)
 $$;
 

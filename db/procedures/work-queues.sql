@@ -2568,9 +2568,9 @@ $$;
 -- board member, 14 a vendor>) -> "TemplateID,Mail,Email|..." for each letter template in the mailing matrix, with the
 -- recipient's choice for that correspondence (its default where none is set); '' where no template is in the matrix.
 CREATE OR REPLACE FUNCTION GetMailMatrixSettingsForID(p_RefID integer, p_ObjectType integer) RETURNS text LANGUAGE sql STABLE AS $$
-  SELECT coalesce(string_agg(d.TemplateID || ',' || coalesce(m.Mail, (d.DefaultBitMask & 1) <> 0) || ',' || coalesce(m.Email, (d.DefaultBitMask & 2) <> 0), '|'
+  SELECT coalesce(string_agg(d.TemplateID || ',' || coalesce(m."Mail", (d.DefaultBitMask & 1) <> 0) || ',' || coalesce(m."Email", (d.DefaultBitMask & 2) <> 0), '|'
                              ORDER BY d.TemplateID), '')
   FROM MailingMatrixDefaults d
-    LEFT JOIN LoadMailingMatrixItems($1, CASE $2 WHEN 25 THEN 1 WHEN 14 THEN 2 ELSE 0 END) m ON lower(m.Correspondence) = lower(d.Correspondence)
+    LEFT JOIN LoadMailingMatrixItems($1, CASE $2 WHEN 25 THEN 1 WHEN 14 THEN 2 ELSE 0 END) m ON lower(m."Correspondence") = lower(d.Correspondence)
   WHERE coalesce(d.TemplateID, 0) > 0 AND coalesce(d.UserType, 0) = CASE $2 WHEN 25 THEN 1 WHEN 14 THEN 2 ELSE 0 END
 $$;

@@ -96,4 +96,22 @@ Public Class Issue32RecheckTests
                 End Sub)
         Assert.Equal({"Wide Check"}, Fill("SELECT Name FROM CheckSettings").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray())
     End Sub
+
+    ' Vendors (Manage Vendors, Mailing Matrix tab): the vendor's kind of correspondence is listed with its choice of mail
+    ' and e-mail (Bright Spark Electric: Remittance Advice by e-mail).
+    <Fact>
+    Public Sub VendorMailingMatrix_ListsTheVendorsCorrespondence()
+        GetType(AP___Vendor_Management.ucVendorInfo).Assembly.GetType("AP___Vendor_Management.Globals").GetProperty("DT").SetValue(Nothing, mDB.Data)
+        Dim row = Fill("EXEC LoadVendors").Select("VendorID = 2")(0)
+        Sta.Run(Sub()
+                    Using host As New Form, u As New AP___Vendor_Management.ucVendorInfo()
+                        host.Controls.Add(u)
+                        host.Show()
+                        u.LoadThisVendor(New APClasses.Vendor(row, mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1))
+                        Dim view = Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(u, "gvMailMatrix")
+                        Assert.Equal({"Correspondence", "Mail", "Email"}, view.Columns.Cast(Of DevExpress.XtraGrid.Columns.GridColumn)().Where(Function(c) c.Visible).OrderBy(Function(c) c.VisibleIndex).Select(Function(c) c.FieldName).ToArray())
+                        Assert.Equal({"Remittance Advice|False|True"}, Enumerable.Range(0, view.RowCount).Select(Function(i) view.GetRowCellValue(i, "Correspondence") & "|" & view.GetRowCellValue(i, "Mail") & "|" & view.GetRowCellValue(i, "Email")).ToArray())
+                    End Using
+                End Sub)
+    End Sub
 End Class
