@@ -36,6 +36,8 @@ namespace DevExpress.XtraEditors
             foreach (var r in Properties.Rows()) if (Properties.DisplayOf(r) == text) return Properties.ValueOf(r);
             return string.IsNullOrEmpty(text) ? null : EditValue;
         }
+        /// <summary>The box shows the chosen row's display text, also for a text key ("2").</summary>
+        protected override string EditText(object value) => Properties.GetDisplayText(value);
         protected override void OnMouseWheel(MouseEventArgs e) { base.OnMouseWheel(e); Properties.RaiseMouseWheel(this, e); }
         protected override Control CreatePopupControl()
         {

@@ -114,4 +114,15 @@ Public Class Issue32RecheckTests
                     End Using
                 End Sub)
     End Sub
+
+    ' Corporate accounting (Tools > Add Charge): the new charge's client is shown by its name (its key is text).
+    <Fact>
+    Public Sub AddCharge_ShowsTheClientByName()
+        Sta.Run(Sub()
+                    Using f As New CalveNix.frmMCBCreateCharge(mDB.Data, SharedObjects.Globals.gUsr)
+                        f.Show()
+                        Assert.Equal("Harbor View Rentals", Field(Of DevExpress.XtraEditors.LookUpEdit)(f, "cmbClients").Text)
+                    End Using
+                End Sub)
+    End Sub
 End Class
