@@ -974,3 +974,5 @@ WHERE DefinitionName = 'First Community Bank Lockbox';
 -- Check of issue 32 (h8): the administrator Maria Lopez works in every association (All Data), so the pickers that offer
 -- the user's associations (udfGetAssignedClients: the interest run's client selection, the alert engine) list them.
 UPDATE Employees SET AllData = true WHERE Email = 'maria.lopez@example.com';
+-- Willow Creek HOA's checks carry its two signers' signatures (Clients.SigCount), so its accounting setup offers them.
+UPDATE Clients SET SigCount = 2 WHERE ClientCode = 'WCH';

@@ -2962,7 +2962,6 @@ CREATE TABLE IF NOT EXISTS PaymentWorkflowDefinitions (
   APAutomationAPApprovalDate integer,
   APAutomationEnableManagerApproval boolean,
   APAutomationManagerApprovalDate integer,
-  ID integer GENERATED ALWAYS AS (WorkflowID) STORED,
   CreatedBy integer,
   DateCreated timestamp DEFAULT LOCALTIMESTAMP,
   LastModified timestamp,

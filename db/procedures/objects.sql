@@ -355,7 +355,8 @@ CREATE VIEW AccountDetail AS
                    WHERE g.AccountID = a.AccountID AND NOT coalesce(g.IsDeleted, false)
                      AND g.PostingDate >= make_date(CASE WHEN extract(month FROM LOCALTIMESTAMP) >= coalesce(nullif(c.FYStartMonth, 0), 1)
                                                          THEN extract(year FROM LOCALTIMESTAMP)::int ELSE extract(year FROM LOCALTIMESTAMP)::int - 1 END,
-                                                    coalesce(nullif(c.FYStartMonth, 0), 1), 1)), 0) AS FYBalance
+                                                    coalesce(nullif(c.FYStartMonth, 0), 1), 1)), 0) AS FYBalance,
+         (a.AccountNumber || ' - ' || coalesce(a.AccountName, ''))::varchar AS DisplayName
   FROM Accounts a LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID;
 
 -- CommonFunctions.GetAccount: "LoadAccount" (@in_AccountID) -> the account.

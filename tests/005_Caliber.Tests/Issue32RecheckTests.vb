@@ -125,4 +125,16 @@ Public Class Issue32RecheckTests
                     End Using
                 End Sub)
     End Sub
+    ' Check signers (client dashboard > Client Info > Accounting Setup): Willow Creek's setup opens and offers its signers,
+    ' the employee Maria Lopez first and the board's Linda Park second.
+    <Fact>
+    Public Sub AccountingSetup_OffersTheAssociationsTwoSigners()
+        Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(New Common_Objects.Client(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1) With {.ClientID = 1})
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmChangeCorpClientAccountingInfo(False)
+                        f.Show()
+                        Assert.Equal({"Maria Lopez", "Linda Park (Client Contact)"}, {Field(Of Control)(f, "cboFirstSigner").Text, Field(Of Control)(f, "cboSecondSigner").Text})
+                    End Using
+                End Sub)
+    End Sub
 End Class
