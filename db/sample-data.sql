@@ -1021,3 +1021,8 @@ INSERT INTO ArcProcessTypeLinks (ProcessID, TypeID) SELECT p.ProcessID, t.ID FRO
 WHERE p.ProcessName = 'Architectural review' AND t.ArchitecturalType = 'Fence';
 UPDATE Contacts c SET Address1 = u.Address1, City = u.City, State = u.State, ZipCode = u.ZipCode
 FROM Units u WHERE u.Address1 = CASE c.DisplayName WHEN 'James Carter' THEN '12 Willow Ln' WHEN 'Ana Silva' THEN '14 Willow Ln' END;
+-- Check of issue 32 (h8): the administrator Maria Lopez works in every association (All Data), so the pickers that offer
+-- the user's associations (udfGetAssignedClients: the interest run's client selection, the alert engine) list them.
+UPDATE Employees SET AllData = true WHERE Email = 'maria.lopez@example.com';
+-- Willow Creek HOA's checks carry its two signers' signatures (Clients.SigCount), so its accounting setup offers them.
+UPDATE Clients SET SigCount = 2 WHERE ClientCode = 'WCH';

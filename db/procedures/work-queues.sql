@@ -2574,8 +2574,8 @@ $$;
 -- board member, 14 a vendor>) -> "TemplateID,Mail,Email|..." for each letter template in the mailing matrix, with the
 -- recipient's choice for that correspondence (its default where none is set); '' where no template is in the matrix.
 CREATE OR REPLACE FUNCTION GetMailMatrixSettingsForID(p_RefID integer, p_ObjectType integer) RETURNS text LANGUAGE sql STABLE AS $$
-  SELECT coalesce(string_agg(i.TemplateID || ',' || m.Mail || ',' || m.Email, '|' ORDER BY i.TemplateID), '')
-  FROM MailingMatrixItems i JOIN LoadMailingMatrixItems($1, CASE $2 WHEN 25 THEN 1 WHEN 14 THEN 2 ELSE 0 END) m ON m.MailingMatrixID = i.MailingMatrixID
+  SELECT coalesce(string_agg(i.TemplateID || ',' || m."Mail" || ',' || m."Email", '|' ORDER BY i.TemplateID), '')
+  FROM MailingMatrixItems i JOIN LoadMailingMatrixItems($1, CASE $2 WHEN 25 THEN 1 WHEN 14 THEN 2 ELSE 0 END) m ON m."MailingMatrixID" = i.MailingMatrixID
   WHERE coalesce(i.TemplateID, 0) > 0
 $$;
 
