@@ -69,6 +69,6 @@ namespace DevExpress.XtraCharts
         internal static double ToDouble(object v) => v == null || v is DBNull ? 0 : Convert.ToDouble(v);
 
         internal static object Read(object row, string member) =>
-            string.IsNullOrEmpty(member) ? null : TypeDescriptor.GetProperties(row)[member]?.GetValue(row);
+            string.IsNullOrEmpty(member) ? null : TypeDescriptor.GetProperties(row).Find(member, true)?.GetValue(row);
     }
 }
