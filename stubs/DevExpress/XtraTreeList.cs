@@ -225,7 +225,7 @@ namespace DevExpress.XtraTreeList
             Selection = new TreeListMultiSelection(this);
             OptionsView.Owner = this;
             View.AfterSelect += (s, e) => { if (!syncing && e.Node?.Tag is TreeListNode n) { FocusedNode = n; if (!Selection.Contains(n)) { Selection.Clear(); Selection.Add(n); } } };
-            View.BeforeExpand += (s, e) => { if (e.Node.Tag is TreeListNode n) { var a = new BeforeExpandEventArgs(n); BeforeExpand?.Invoke(this, a); e.Cancel = !a.CanExpand; } };
+            View.BeforeExpand += (s, e) => { if (e.Node.Tag is TreeListNode n) { var a = new BeforeExpandEventArgs(n); BeforeExpand?.Invoke(this, a); e.Cancel = !a.CanExpand; foreach (var r in e.Node.Nodes.Cast<TreeNode>().Where(x => x.Tag == null).ToList()) r.Remove(); } };
             View.AfterExpand += (s, e) => { if (e.Node.Tag is TreeListNode n) { n.expanded = true; AfterExpand?.Invoke(this, new NodeEventArgs(n)); } };
             View.BeforeCollapse += (s, e) => { if (e.Node.Tag is TreeListNode n) { var a = new BeforeCollapseEventArgs(n); BeforeCollapse?.Invoke(this, a); e.Cancel = !a.CanCollapse; } };
             View.BeforeCheck += (s, e) =>
@@ -526,7 +526,15 @@ namespace DevExpress.XtraTreeList.Nodes
         public object Tag { get; set; }
         bool hasChildren;
         /// <summary>True when the node has child nodes or is marked as having some still to load.</summary>
-        public bool HasChildren { get => hasChildren || Nodes.Count > 0; set => hasChildren = value; }
+        public bool HasChildren { get => hasChildren || Nodes.Count > 0; set { hasChildren = value; SyncPlaceholder(); } }
+        /// <summary>A node marked as having children still to load shows its expander by an empty row, dropped once it has children.</summary>
+        internal void SyncPlaceholder()
+        {
+            if (ViewNode == null) return;
+            var row = ViewNode.Nodes.Cast<TreeNode>().FirstOrDefault(n => n.Tag == null);
+            if (hasChildren && Nodes.Count == 0) { if (row == null) ViewNode.Nodes.Add(new TreeNode()); }
+            else row?.Remove();
+        }
         public int Level => ParentNode == null ? 0 : ParentNode.Level + 1;
         public int Index => owner?.IndexOf(this) ?? -1;
         public bool Visible { get; set; } = true;
@@ -613,6 +621,7 @@ namespace DevExpress.XtraTreeList.Nodes
             node.ViewNode = new TreeNode(node.Text) { Tag = node, Checked = node.check };
             vn.Add(node.ViewNode);
             foreach (TreeListNode c in node.Nodes) node.Nodes.Show(c);
+            node.SyncPlaceholder(); ParentNode?.SyncPlaceholder();
             if (node.expanded) node.ViewNode.Expand();
         }
         public void Remove(TreeListNode node)
