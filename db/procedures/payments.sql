@@ -913,7 +913,7 @@ BEGIN
 END $$;
 
 -- frmDelinquencyViewer: the delinquencies the viewer's filters select (a homeowner account, a
--- group, a client or a division; open and/or closed; a process, stages, a vendor (-1: any), dates).
+-- group, a client or a division; open and/or closed (neither: both); a process, stages, a vendor (-1: any), dates).
 CREATE OR REPLACE FUNCTION LoadDelinquencies(p_unitaccountid integer, p_groupid integer, p_clientid integer, p_divisionid integer, p_statusopen boolean,
   p_statusclosed boolean, p_processid integer, p_stageids varchar, p_vendorid integer, p_usedates boolean, p_datestart timestamp, p_dateend timestamp,
   p_userid integer, p_showinactiveclients boolean)
@@ -932,7 +932,7 @@ LANGUAGE sql AS $$
     AND (COALESCE(p_groupid, 0) = 0 OR r.GroupID = p_groupid)
     AND (COALESCE(p_clientid, 0) = 0 OR r.ClientID = p_clientid)
     AND (COALESCE(p_divisionid, 0) = 0 OR r.DivisionID = p_divisionid)
-    AND ((COALESCE(p_statusopen, false) AND r.Closed = 0) OR (COALESCE(p_statusclosed, false) AND r.Closed <> 0))
+    AND (NOT (COALESCE(p_statusopen, false) OR COALESCE(p_statusclosed, false)) OR (p_statusopen AND r.Closed = 0) OR (p_statusclosed AND r.Closed <> 0))
     AND (COALESCE(p_processid, 0) <= 0 OR r.ProcessID = p_processid)
     AND (COALESCE(p_stageids, '') IN ('', '-1') OR r.StageID::text = ANY (string_to_array(replace(p_stageids, ' ', ''), ',')))
     AND (COALESCE(p_vendorid, 0) <= 0 OR r.VendorID = p_vendorid)
