@@ -1072,11 +1072,11 @@ Public Class ucDocuments
     Private Sub dgDocs_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgDocs.MouseEnter, ToolStrip1.MouseEnter
         ' Paste availability is recomputed each time the pointer enters the grid or toolbar, and
         ' cleared on leave. Or evaluates both clipboard checks.
-        tsbPaste.Enabled = Clipboard.ContainsFileDropList Or Clipboard.GetDataObject.GetDataPresent("FileGroupDescriptor")
+        tsbPaste.Enabled = Clipboard.ContainsFileDropList Or Clipboard.ContainsData("FileGroupDescriptor")
     End Sub
 
     Private Sub ToolStrip1_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStrip1.MouseEnter
-        tsbPaste.Enabled = Clipboard.ContainsFileDropList Or Clipboard.GetDataObject.GetDataPresent("FileGroupDescriptor")
+        tsbPaste.Enabled = Clipboard.ContainsFileDropList Or Clipboard.ContainsData("FileGroupDescriptor")
     End Sub
 
     Private Sub dgDocs_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgDocs.MouseLeave, ToolStrip1.MouseLeave
@@ -1088,7 +1088,7 @@ Public Class ucDocuments
         EditToolStripMenuItem.Enabled = (Not ViewOnly) AndAlso dgDocs.SelectedRows.Count > 0
         DeleteToolStripMenuItem.Enabled = (Not ViewOnly) AndAlso dgDocs.SelectedRows.Count > 0
         CopyToolStripMenuItem.Enabled = dgDocs.SelectedRows.Count > 0
-        PasteToolStripMenuItem.Enabled = (Not ViewOnly) AndAlso (Clipboard.ContainsFileDropList Or Clipboard.GetDataObject.GetDataPresent("FileGroupDescriptor"))
+        PasteToolStripMenuItem.Enabled = (Not ViewOnly) AndAlso (Clipboard.ContainsFileDropList Or Clipboard.ContainsData("FileGroupDescriptor"))
         NewToolStripMenuItem.Enabled = (Not ViewOnly)
     End Sub
 
