@@ -290,6 +290,14 @@ LANGUAGE sql STABLE AS $$
   WHERE vi.VendorID = $1 AND NOT vi.IsDeleted ORDER BY vi.ExpirationDate
 $$;
 
+-- frmProblem / frmInvoiceEntry: "dbo.GetInsuranceStatusForVendor(<VendorID>)" -> 1 while a policy of the vendor is in force,
+-- 2 when its policies have all expired, 0 when it has none (the callers take 0 and 2 as lapsed).
+CREATE OR REPLACE FUNCTION GetInsuranceStatusForVendor(VendorID integer) RETURNS integer
+LANGUAGE sql STABLE AS $$
+  SELECT CASE WHEN bool_or(vi.ExpirationDate >= CURRENT_DATE) THEN 1 WHEN count(*) > 0 THEN 2 ELSE 0 END
+  FROM VendorInsurance vi WHERE vi.VendorID = $1 AND NOT vi.IsDeleted
+$$;
+
 -- frmInvoiceEntry, frmRecurringInvoices, frmMemorizedInvoices, 060: "LoadRecurringInvoiceCategories" -> CategoryID, Category.
 CREATE OR REPLACE FUNCTION LoadRecurringInvoiceCategories() RETURNS TABLE (CategoryID integer, Category varchar, RecInvCategoryID integer)
 LANGUAGE sql STABLE AS $$ SELECT c.CategoryID, c.Category, c.CategoryID FROM RecurringInvoiceCategories c WHERE NOT c.IsDeleted ORDER BY c.Category $$;

@@ -38,4 +38,15 @@ Public Class Issue31RecheckTests
                 End Sub)
     End Sub
 
+    ' New work order (frmProblem): the vendor picked, whose insurance the company does not track, is
+    ' not shown as lapsed (the form asks the data host for the vendor's insurance status).
+    <Fact>
+    Public Sub NewWorkOrder_TheVendorPickedIsNotShownAsLapsed()
+        Sta.Run(Sub()
+                    Using f As New frmProblem()
+                        Assert.False(CBool(f.GetType().GetMethod("IsInsuranceExpired", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {1})))
+                    End Using
+                End Sub)
+    End Sub
+
 End Class
