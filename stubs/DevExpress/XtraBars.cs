@@ -151,12 +151,21 @@ namespace DevExpress.XtraBars
             set
             {
                 if (form == value) return;
-                if (form != null) foreach (var d in DockControls) if (d.Parent == form) form.Controls.Remove(d);
+                if (form != null) { form.ControlAdded -= KeepDockControlsOuter; foreach (var d in DockControls) if (d.Parent == form) form.Controls.Remove(d); }
                 form = value;
                 // a TabControl holds only TabPages: there the dock controls stay where the code puts them
-                if (form != null && !(form is TabControl)) foreach (var d in DockControls) if (!(d is StandaloneBarDockControl)) form.Controls.Add(d);
+                if (form != null && !(form is TabControl)) { foreach (var d in DockControls) if (!(d is StandaloneBarDockControl)) form.Controls.Add(d); form.ControlAdded += KeepDockControlsOuter; }
                 HookShortcuts();
             }
+        }
+        /// <summary>A form's designer adds its dock controls again after its other controls, which .NET takes as
+        /// sending them to the back (docked first, outermost); Mono leaves a control it already holds where it is,
+        /// so each control added to the form puts the dock controls behind it again (the top one last).</summary>
+        void KeepDockControlsOuter(object sender, ControlEventArgs e)
+        {
+            if (e.Control is BarDockControl) return;
+            foreach (var side in new[] { DockStyle.Left, DockStyle.Right, DockStyle.Bottom, DockStyle.Top })
+                foreach (var d in DockControls) if (d.Parent == form && d.Dock == side && !(d is StandaloneBarDockControl)) d.SendToBack();
         }
         public void BeginInit() { }
         public void EndInit() { }
