@@ -5119,6 +5119,7 @@ CREATE TABLE IF NOT EXISTS PrintedDocuments (
   TemplateID integer,
   IsReprint boolean,
   IsPDF boolean,
+  DocBLOB bytea,
   IsDeleted boolean NOT NULL DEFAULT false,
   DatePrinted timestamp DEFAULT LOCALTIMESTAMP,
   DateCreated timestamp DEFAULT now()

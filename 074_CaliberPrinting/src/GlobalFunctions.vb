@@ -213,10 +213,8 @@ Public Class PrintDocument
         End Get
         Set(ByVal Value As String)
             mFilePathRTF = Value
-            ' Lowercases the whole path and replaces every ".rtf", not just the extension:
-            ' "C:\Out\Letter.RTF" gives "c:\out\letter.pdf". Value must not be Nothing, or
-            ' ToLower throws.
-            mFilePathPDF = Value.ToLower.Replace(".rtf", ".pdf")
+            ' The same path with the extension ".pdf": "C:\Out\Letter.RTF" gives "C:\Out\Letter.pdf".
+            mFilePathPDF = IO.Path.ChangeExtension(Value, ".pdf")
         End Set
     End Property
     Public ReadOnly Property FilePathPDF() As String

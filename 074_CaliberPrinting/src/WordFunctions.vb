@@ -97,8 +97,7 @@ Module WordFunctions
         KillWordProcesses()
 
         Try
-            'CLSID for Microsoft Word
-            CreateWordApplication = CType(Activator.CreateInstance(System.Runtime.InteropServices.Marshal.GetTypeFromCLSID(New Guid("000209FF-0000-0000-C000-000000000046"))), Microsoft.Office.Interop.Word.Application)
+            CreateWordApplication = New Microsoft.Office.Interop.Word.Application()
             Dim word_process As New Common_Objects.WordProcess(CreateWordApplication)
             wordProcesses.Add(word_process)
 

@@ -24,7 +24,7 @@ namespace DevExpress.XtraPdfViewer
         public void LoadDocument(string path)
         {
             if (!System.IO.File.Exists(path)) throw new System.IO.FileNotFoundException(path);
-            DocumentFilePath = path;
+            DocumentFilePath = System.IO.Path.GetFullPath(path); // the print command takes the machine's own form of the path
         }
 
         public void CloseDocument() { DocumentFilePath = null; }

@@ -1,6 +1,7 @@
 // Stand-in for Microsoft.Office.Interop.Word (the Word automation objects); no Word is to be had here.
 // Only the members the project's files call. A document made from a file keeps that file's bytes;
-// SaveAs2 writes them to the new path. Export to PDF needs Word itself and throws NotSupportedException.
+// SaveAs2 writes them to the new path. Export to PDF writes the document's text (an RTF file read by
+// WinForms' RichTextBox, else the text typed into it) as plain text lines, with PDFsharp; XPS needs Word.
 using System;
 using System.Collections.Generic;
 using System.IO;
@@ -96,7 +97,16 @@ namespace Microsoft.Office.Interop.Word
             WdExportCreateBookmarks CreateBookmarks = WdExportCreateBookmarks.wdExportCreateNoBookmarks, bool DocStructureTags = true,
             bool BitmapMissingFonts = true, bool UseISO19005_1 = false)
         {
-            throw new NotSupportedException("Exporting a document as " + ExportFormat + " needs Microsoft Word.");
+            if (ExportFormat != WdExportFormat.wdExportFormatPDF) throw new NotSupportedException("Exporting a document as " + ExportFormat + " needs Microsoft Word.");
+            var text = Text.ToString();
+            if (content.Length > 0)
+                using (var rtb = new System.Windows.Forms.RichTextBox())
+                {
+                    var s = System.Text.Encoding.Default.GetString(content);
+                    if (s.StartsWith(@"{\rtf")) rtb.Rtf = s; else rtb.Text = s;
+                    text = rtb.Text;
+                }
+            PdfText.Write(text, OutputFileName, PageSetup);
         }
         public void Close(object SaveChanges = null, object OriginalFormat = null, object RouteDocument = null) { owner.Remove(this); }
     }

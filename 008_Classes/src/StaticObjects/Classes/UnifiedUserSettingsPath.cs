@@ -131,12 +131,6 @@ namespace StaticObjects.Classes
                                 {
                                     System.IO.Directory.CreateDirectory(sPath + "\\Caliber\\temp\\");
                                 }
-                                // Windows paths are normally case-insensitive, so this usually
-                                // finds the folder made from "temp" just above.
-                                if (!System.IO.Directory.Exists(sPath + "\\Caliber\\Temp\\"))
-                                {
-                                    System.IO.Directory.CreateDirectory(sPath + "\\Caliber\\Temp\\");
-                                }
                                 if (!System.IO.Directory.Exists(sPath + "\\Caliber\\Documents\\"))
                                 {
                                     System.IO.Directory.CreateDirectory(sPath + "\\Caliber\\Documents\\");
