@@ -771,11 +771,13 @@ LANGUAGE sql STABLE AS $$
   WHERE c.ClientID = $1 AND NOT coalesce(c.IsDeleted, false) ORDER BY c.CostCenterNumber, c.CostCenterName
 $$;
 
--- frmMCBRunBilling, frmSelectMCBClients: the active clients to bill, each unticked (Selected).
+-- frmMCBRunBilling, frmSelectMCBClients: the active clients to bill, each unticked (Selected), with the code
+-- the run's skipped-rows list shows (GetClientCode).
+DROP FUNCTION IF EXISTS MCB_LoadBillingClients();
 CREATE OR REPLACE FUNCTION MCB_LoadBillingClients()
-RETURNS TABLE (Selected boolean, ClientID integer, ClientName varchar)
+RETURNS TABLE (Selected boolean, ClientID integer, ClientName varchar, ClientCode varchar)
 LANGUAGE sql STABLE AS $$
-  SELECT false, c.ClientID, c.ClientName FROM Clients c WHERE NOT c.IsDeleted AND NOT c.InActive ORDER BY c.ClientName
+  SELECT false, c.ClientID, c.ClientName, c.ClientCode::varchar FROM Clients c WHERE NOT c.IsDeleted AND NOT c.InActive ORDER BY c.ClientName
 $$;
 
 -- usMCBChargesDashboard: count and total of the charges in each status (of one client when ClientId is given).

@@ -326,10 +326,12 @@ CREATE VIEW PostingCodeDetail AS
   FROM PostingCodes pc;
 
 -- Client.LoadPostingCodes and the AR screens: "EXEC LoadPostingCodes <ClientID>" -> the client's codes
--- and the shared ones (ClientID 0), by precedence.
+-- and the shared ones (ClientID 0), by precedence; ClientID -2 (frmMCBRunBilling) stands for the company's
+-- accounting org: the corporate accounting client's codes (MainModule 5, as LoadCorporateClient).
 CREATE OR REPLACE FUNCTION LoadPostingCodes(p_ClientID integer) RETURNS SETOF PostingCodeDetail
 LANGUAGE sql STABLE AS $$
-  SELECT * FROM PostingCodeDetail pc WHERE NOT coalesce(pc.IsDeleted, false) AND (pc.ClientID = $1 OR coalesce(pc.ClientID, 0) = 0)
+  SELECT * FROM PostingCodeDetail pc WHERE NOT coalesce(pc.IsDeleted, false) AND (pc.ClientID = $1 OR coalesce(pc.ClientID, 0) = 0
+    OR $1 = -2 AND pc.ClientID = (SELECT c.ClientID FROM Clients c WHERE c.MainModule = 5 AND NOT c.IsDeleted ORDER BY c.ClientID LIMIT 1))
   ORDER BY pc.Precedence, pc.PostingCode
 $$;
 
@@ -1721,8 +1723,10 @@ LANGUAGE sql STABLE AS $$
 $$;
 
 -- frmOutputLedgers, frmHomeownerActivityReportOpts: "EXEC LoadClientTransactionAccounts <ClientID>" -> the
--- transaction accounts with the client's link (LinkIsDeleted, IsDefault) and how many entries use each.
-CREATE OR REPLACE FUNCTION LoadClientTransactionAccounts(p_ClientID integer) RETURNS TABLE (TAcctID integer, TAcctName varchar, Description text,
+-- transaction accounts with the client's link (LinkIsDeleted, IsDefault) and how many entries use each;
+-- frmMCBBillingRecord, frmMCBRunBilling add a type 1: the corporate accounting ones (IsCorpAcctTA) alone.
+DROP FUNCTION IF EXISTS LoadClientTransactionAccounts(integer);
+CREATE OR REPLACE FUNCTION LoadClientTransactionAccounts(p_ClientID integer, p_TAType integer DEFAULT 0) RETURNS TABLE (TAcctID integer, TAcctName varchar, Description text,
   DefaultLinkToClient boolean, InterestBearing boolean, Interest numeric, ACHOutputAccount boolean, SecDeposit boolean, IsCorpAcctTA boolean,
   IsDefault boolean, LinkID integer, LinkIsDeleted boolean, SystemTAcctID varchar, TransCount integer)
 LANGUAGE sql STABLE AS $$
@@ -1730,7 +1734,7 @@ LANGUAGE sql STABLE AS $$
          t.IsCorpAcctTA, coalesce(l.IsDefault, false), l.LinkID, l.IsDeleted, t.SystemTAcctID::varchar,
          (SELECT count(*)::integer FROM ARTransactions a WHERE a.ClientID = $1 AND a.TAcctID = t.TAcctID AND NOT a.IsDeleted)
   FROM TransactionAccounts t JOIN LinkClientToTransactionAccount l ON l.TAcctID = t.TAcctID AND l.ClientID = $1
-  WHERE NOT t.IsDeleted ORDER BY t.TAcctName
+  WHERE NOT t.IsDeleted AND ($2 <> 1 OR coalesce(t.IsCorpAcctTA, false)) ORDER BY t.TAcctName
 $$;
 
 -- frmTransactionAccounts and the settings: "LoadTransactionAccounts" -> every transaction account.

@@ -1207,7 +1207,10 @@ namespace DevExpress.XtraGrid.Views.Grid
                 if (e.RowIndex < 0) return;
                 var c = e.ColumnIndex >= 0 ? g.Columns[e.ColumnIndex].Tag as GridColumn : null;
                 int h = HandleOfGridRow(e.RowIndex);
-                RowCellClick?.Invoke(this, new RowCellClickEventArgs(new DXMouseEventArgs(e.Button, e.Clicks, e.X, e.Y, e.Delta), h, c, c == null ? null : GetRowCellValue(h, c)));
+                // as in the suite, a click that opens a cell's editor goes to the editor (an editable check box cell
+                // toggles itself and posts its value); RowCellClick comes only for cells the click doesn't edit
+                bool edited = e.ColumnIndex >= 0 && g.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn && !IsGroupRow(h) && !g.ReadOnly && !g.Columns[e.ColumnIndex].ReadOnly;
+                if (!edited) RowCellClick?.Invoke(this, new RowCellClickEventArgs(new DXMouseEventArgs(e.Button, e.Clicks, e.X, e.Y, e.Delta), h, c, c == null ? null : GetRowCellValue(h, c)));
                 RowClick?.Invoke(this, new RowClickEventArgs(new DXMouseEventArgs(e.Button, e.Clicks, e.X, e.Y, e.Delta), h) { HitInfo = CalcHitInfo(g.PointToClient(Cursor.Position)) });
             };
             g.CellMouseDoubleClick += (s, e) => { if (e.RowIndex >= 0) ToggleGroup(HandleOfGridRow(e.RowIndex)); };
