@@ -972,12 +972,10 @@ UPDATE ImportDefinitions SET DefinitionBlob = convert_to(replace(replace(replace
 WHERE DefinitionName = 'First Community Bank Lockbox';
 
 -- Corporate billing run (issue 32, point 13): the management company as the vendor its associations pay, the
--- corporate accounting payee (CorporateAccountingPayee) that the run bills through, assigned to both associations.
+-- corporate accounting payee (CorporateAccountingPayee) that the run bills through.
 INSERT INTO Vendors (CompanyName, VendorCode, Address1, City, State, Zip, Country, Phone, Email, PrimaryContactName, CorporateAccountingPayee)
 VALUES ('Lakeside Property Management', 'LPM', '100 Harbor Way', 'Springfield', 'OR', '97477', 'USA', '555-0100', 'billing@lakeside.example.com',
         'Maria Lopez', true);
-INSERT INTO VendorAssignments (VendorID, RefID, RefType, DoNotAllow)
-SELECT v.VendorID, c.ClientID, 1, false FROM Vendors v, Clients c WHERE v.VendorCode = 'LPM' AND c.ClientCode IN ('WCH', 'HVR');
 -- Each association books the fee to a management fees expense account of its own (the item's GLAccountID).
 INSERT INTO Accounts (ClientID, AccountNumber, AccountName, AccountTypeID, DisplayOrder, IsBankLink, BankID, Reserve, CheckNumberSeries, StartingCheckNumber)
 SELECT c.ClientID, '5300', 'Management Fees', 5, 10, false, 0, false, 0, 1 FROM Clients c WHERE c.ClientCode IN ('WCH', 'HVR');

@@ -56,6 +56,6 @@ Public Class PayablesJobTests2
                          Return ids
                      End Function
         Assert.Equal({1}, listed(1))
-        Assert.Equal({1, 2}, listed(-1))
+        Assert.Equal({1, 2, 3}, listed(-1))
     End Sub
 End Class
