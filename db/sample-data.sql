@@ -1026,3 +1026,13 @@ FROM Units u WHERE u.Address1 = CASE c.DisplayName WHEN 'James Carter' THEN '12 
 UPDATE Employees SET AllData = true WHERE Email = 'maria.lopez@example.com';
 -- Willow Creek HOA's checks carry its two signers' signatures (Clients.SigCount), so its accounting setup offers them.
 UPDATE Clients SET SigCount = 2 WHERE ClientCode = 'WCH';
+-- Corporate billing run (issue 32, point 13): the management company as the vendor its associations pay, the
+-- corporate accounting payee (CorporateAccountingPayee) that the run bills through.
+INSERT INTO Vendors (CompanyName, VendorCode, Address1, City, State, Zip, Country, Phone, Email, PrimaryContactName, CorporateAccountingPayee)
+VALUES ('Lakeside Property Management', 'LPM', '100 Harbor Way', 'Springfield', 'OR', '97477', 'USA', '555-0100', 'billing@lakeside.example.com',
+        'Maria Lopez', true);
+-- Each association books the fee to a management fees expense account of its own (the item's GLAccountID).
+INSERT INTO Accounts (ClientID, AccountNumber, AccountName, AccountTypeID, DisplayOrder, IsBankLink, BankID, Reserve, CheckNumberSeries, StartingCheckNumber)
+SELECT c.ClientID, '5300', 'Management Fees', 5, 10, false, 0, false, 0, 1 FROM Clients c WHERE c.ClientCode IN ('WCH', 'HVR');
+UPDATE MCBBillingItems i SET GLAccountID = a.AccountID FROM Accounts a
+WHERE a.ClientID = i.ClientID AND a.AccountNumber = '5300' AND i.Name = 'Monthly management fee';
