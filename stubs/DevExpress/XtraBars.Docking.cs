@@ -1,7 +1,8 @@
 // Stand-in for the DevExpress WinForms suite: DevExpress.XtraBars.Docking (DockManager, DockPanel).
 // Only the members the project's files call. A DockPanel is a WinForms Panel docked to one side of the
 // manager's form (or floated in a tool window); its caption bar closes it, its inner edge resizes it,
-// an auto-hidden panel shrinks to its caption and slides open on hover. Layouts are saved as XML.
+// an auto-hidden panel leaves a tab in its side's strip: a click on the tab slides it open, a click on
+// the tab again or anywhere outside the panel hides it. Layouts are saved as XML.
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -197,7 +198,7 @@ namespace DevExpress.XtraBars.Docking
     public class ControlContainer : Panel { }
 
     /// <summary>A docked tool window: a panel with a caption bar that hosts the controls added to it.</summary>
-    public class DockPanel : Panel
+    public class DockPanel : Panel, IMessageFilter
     {
         const int CaptionHeight = 22, Grip = 5;
         DockingStyle dock = DockingStyle.Float;
@@ -329,14 +330,13 @@ namespace DevExpress.XtraBars.Docking
         }
 
         Button stripButton;
-        /// <summary>The caption button an auto-hidden panel leaves in its side's strip; hovering it slides the panel open.</summary>
+        /// <summary>The caption button an auto-hidden panel leaves in its side's strip; clicking it slides the panel open or shut.</summary>
         Button StripButton
         {
             get
             {
                 if (stripButton != null) return stripButton;
                 stripButton = new Button { AutoSize = true, FlatStyle = FlatStyle.Flat, Margin = new Padding(1) };
-                stripButton.MouseEnter += (s, e) => ShowSliding();
                 stripButton.Click += (s, e) => { if (slidOpen) HideSliding(); else ShowSliding(); };
                 return stripButton;
             }
@@ -383,18 +383,19 @@ namespace DevExpress.XtraBars.Docking
         public void ShowSliding()
         {
             if (visibility != DockVisibility.AutoHide || slidOpen) return;
-            slidOpen = true; base.Visible = true; BringToFront();
+            slidOpen = true; base.Visible = true; BringToFront(); Application.AddMessageFilter(this);
         }
         public void HideSliding()
         {
             if (visibility != DockVisibility.AutoHide || !slidOpen) return;
-            slidOpen = false; base.Visible = false;
+            slidOpen = false; base.Visible = false; Application.RemoveMessageFilter(this);
         }
 
-        protected override void OnMouseLeave(EventArgs e)
+        /// <summary>A slid-open panel hides when a mouse button goes down outside it and its tab.</summary>
+        bool IMessageFilter.PreFilterMessage(ref Message m)
         {
-            base.OnMouseLeave(e);
-            if (slidOpen && !ClientRectangle.Contains(PointToClient(MousePosition))) HideSliding();
+            if ((m.Msg == 0x201 || m.Msg == 0x204) && Control.FromHandle(m.HWnd) is Control c && c != this && c != stripButton && !Contains(c)) HideSliding();
+            return false;
         }
 
         Rectangle CloseBox => new Rectangle(Width - CaptionHeight, 2, CaptionHeight - 4, CaptionHeight - 4);
