@@ -1026,3 +1026,11 @@ FROM Units u WHERE u.Address1 = CASE c.DisplayName WHEN 'James Carter' THEN '12 
 UPDATE Employees SET AllData = true WHERE Email = 'maria.lopez@example.com';
 -- Willow Creek HOA's checks carry its two signers' signatures (Clients.SigCount), so its accounting setup offers them.
 UPDATE Clients SET SigCount = 2 WHERE ClientCode = 'WCH';
+-- Corporate transaction account (issue 32, point 13, helper h11): an entry of Harbor View Rentals' corporate transaction
+-- account posted to the client AP takes the association's billing item of the entry's posting code (ApPostingCodeId: the
+-- corporate client's MGMT) and bills the corporate accounting payee, the management company as a vendor (one, if none).
+UPDATE MCBBillingItems i SET ApPostingCodeId = p.PostingCodeID FROM PostingCodes p JOIN Clients c ON c.ClientID = p.ClientID
+WHERE c.ClientCode = 'LPM' AND p.PostingCode = 'MGMT' AND i.Name = 'Monthly management fee';
+INSERT INTO Vendors (CompanyName, VendorCode, Address1, City, State, Zip, Country, Phone, Email, PrimaryContactName, CorporateAccountingPayee)
+SELECT 'Lakeside Property Management', 'LPM', '100 Harbor Way', 'Springfield', 'OR', '97477', 'USA', '555-0100', 'billing@lakeside.example.com', 'Maria Lopez', true
+WHERE NOT EXISTS (SELECT 1 FROM Vendors WHERE CorporateAccountingPayee);
