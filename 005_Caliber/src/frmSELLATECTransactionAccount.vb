@@ -115,6 +115,7 @@ Partial Public Class frmMCBTransactionAccount
                 ' The reversal itself, including the posting-days limit, is handled by
                 ' MCBArTransaction.
                 gCheck.ReverseEntry(CurrentTransaction, fReverseEntry.SelectedDate, gMgmtCoPostingDaysLimit, Me, fReverseEntry.ReversalReason, fReverseEntry.ShowReversal)
+                Me.ReloadThisTransactionAccount()
             End If
         End If
     End Sub
