@@ -1036,3 +1036,11 @@ INSERT INTO Accounts (ClientID, AccountNumber, AccountName, AccountTypeID, Displ
 SELECT c.ClientID, '5300', 'Management Fees', 5, 10, false, 0, false, 0, 1 FROM Clients c WHERE c.ClientCode IN ('WCH', 'HVR');
 UPDATE MCBBillingItems i SET GLAccountID = a.AccountID FROM Accounts a
 WHERE a.ClientID = i.ClientID AND a.AccountNumber = '5300' AND i.Name = 'Monthly management fee';
+-- Corporate transaction account (issue 32, point 13, helper h11): an entry of Harbor View Rentals' corporate transaction
+-- account posted to the client AP takes the association's billing item of the entry's posting code (ApPostingCodeId: the
+-- corporate client's MGMT) and bills the corporate accounting payee, the management company as a vendor (one, if none).
+UPDATE MCBBillingItems i SET ApPostingCodeId = p.PostingCodeID FROM PostingCodes p JOIN Clients c ON c.ClientID = p.ClientID
+WHERE c.ClientCode = 'LPM' AND p.PostingCode = 'MGMT' AND i.Name = 'Monthly management fee';
+INSERT INTO Vendors (CompanyName, VendorCode, Address1, City, State, Zip, Country, Phone, Email, PrimaryContactName, CorporateAccountingPayee)
+SELECT 'Lakeside Property Management', 'LPM', '100 Harbor Way', 'Springfield', 'OR', '97477', 'USA', '555-0100', 'billing@lakeside.example.com', 'Maria Lopez', true
+WHERE NOT EXISTS (SELECT 1 FROM Vendors WHERE CorporateAccountingPayee);
