@@ -923,10 +923,10 @@ Public Class frmMCBAREntry
 
         ' The RTF and PDF get separate GUID names under the user settings temp folder. Neither
         ' file is removed here.
-        Dim rtfPath As String = Common_Objects.Globals.gmUserSettingsPath & "/Temp/" & Guid.NewGuid().ToString() & ".rtf"
+        Dim rtfPath As String = Common_Objects.Globals.gmUserSettingsPath & "/temp/" & Guid.NewGuid().ToString() & ".rtf"
         IO.File.WriteAllText(rtfPath, fileContent)
 
-        Dim pdfPath As String = Common_Objects.Globals.gmUserSettingsPath & "/Temp/" & Guid.NewGuid().ToString() & ".pdf"
+        Dim pdfPath As String = Common_Objects.Globals.gmUserSettingsPath & "/temp/" & Guid.NewGuid().ToString() & ".pdf"
         ConvertRTFToPDF(rtfPath, pdfPath)
 
         Dim sDocTitle = "CorporateInvoice.pdf"

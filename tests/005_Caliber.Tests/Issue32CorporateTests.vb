@@ -12,8 +12,8 @@ Public Class Issue32CorporateTests
         mDB = db
         Caliber.Globals.DT = mDB.Data
         Common_Objects.Globals.DT = mDB.Data
-        ' a settings folder of its own, with the Temp folder the program makes in it
-        Common_Objects.Globals.gmUserSettingsPath = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString(), "Temp")).Parent.FullName & "/"
+        ' a settings folder of its own, with the temp folder the program makes in it
+        Common_Objects.Globals.gmUserSettingsPath = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString(), "temp")).Parent.FullName & "/"
         SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
         Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
         Caliber.Globals.gDepositSettings = New Common_Objects.DepositSettings()
