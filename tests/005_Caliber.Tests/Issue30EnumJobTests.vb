@@ -95,11 +95,7 @@ Public Class Issue30EnumJobTests
                         tree.FocusedNode = tree.Nodes(0).Nodes(1)
                         Assert.Equal("Harbor View Rentals", CType(tree.FocusedNode.Tag, Common_Objects.Client).Name)
                         Dim company = Assert.IsType(Of Caliber.ucCompany)(Caliber.Globals.gCore.CurrentDashboard)
-                        ' Its tool windows load on workers that write to them (chart of accounts: bwLoad); the test waits for them before it closes the windows.
-                        Dim busy = Function() company.GetType().GetFields(Any Xor BindingFlags.Static).Select(Function(f) f.GetValue(company)).OfType(Of Control)().
-                                       SelectMany(Function(c) c.GetType().GetFields(Any Xor BindingFlags.Static).Select(Function(f) f.GetValue(c)).OfType(Of System.ComponentModel.BackgroundWorker)()).Any(Function(w) w.IsBusy)
-                        Dim giveUp = Date.Now.AddSeconds(30)
-                        Do While busy() AndAlso Date.Now < giveUp : Application.DoEvents() : Loop
+                        Sta.WaitForToolWindowWorkers(company)
                     End Using
                 End Sub)
     End Sub

@@ -43,11 +43,7 @@ Public Class Issue33DockTabTests
                         Assert.True(notes.Controls.OfType(Of ControlContainer)().Single().Controls.OfType(Of Caliber.frmAccountNotes)().Single().Visible)
                         tab.PerformClick()
                         Assert.False(notes.Visible)
-                        ' Its tool windows load on workers that write to them; the test waits for them before it closes the windows.
-                        Dim busy = Function() dashboard.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Select(Function(f) f.GetValue(dashboard)).OfType(Of Control)().
-                                       SelectMany(Function(c) c.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Select(Function(f) f.GetValue(c)).OfType(Of System.ComponentModel.BackgroundWorker)()).Any(Function(w) w.IsBusy)
-                        Dim giveUp = Date.Now.AddSeconds(30)
-                        Do While busy() AndAlso Date.Now < giveUp : Application.DoEvents() : Loop
+                        Sta.WaitForToolWindowWorkers(dashboard)
                     End Using
                 End Sub)
     End Sub

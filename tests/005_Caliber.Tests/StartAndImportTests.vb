@@ -46,6 +46,15 @@ Public Module Sta
             Return Me
         End Function
     End Class
+
+    ' Waits (at most 30 s) for the load workers of a dashboard's tool windows, which write to them, before a test closes it.
+    Public Sub WaitForToolWindowWorkers(dashboard As Control)
+        Const Fields = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance
+        Dim busy = Function() dashboard.GetType().GetFields(Fields).Select(Function(f) f.GetValue(dashboard)).OfType(Of Control)().
+                       SelectMany(Function(c) c.GetType().GetFields(Fields).Select(Function(f) f.GetValue(c)).OfType(Of System.ComponentModel.BackgroundWorker)()).Any(Function(w) w.IsBusy)
+        Dim giveUp = Date.Now.AddSeconds(30)
+        Do While busy() AndAlso Date.Now < giveUp : Application.DoEvents() : Loop
+    End Sub
 End Module
 
 ' The program's start as My.Application runs it: the splash screen, then the main window.
