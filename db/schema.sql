@@ -437,7 +437,6 @@ CREATE TABLE IF NOT EXISTS UnitAccounts (
   ManualLoginValue boolean DEFAULT false,
   NoWebLogin boolean DEFAULT false,
   SecurityCode varchar(50),
-  TAcctExt integer DEFAULT 0,
   iColligoAccountID integer DEFAULT 0,
   CreatedBy integer,
   LastModified timestamp,

@@ -218,8 +218,7 @@ BEGIN
   END IF;
 END $$;
 
--- An account with its client's module and AR basis, its alternate status name and its
--- transaction account extension (UnitAccounts.TAcctExt; UnitAccount's constructor).
+-- An account with its client's module and AR basis and its alternate status name (UnitAccount's constructor).
 DROP VIEW IF EXISTS UnitAccountDetail CASCADE;
 CREATE VIEW UnitAccountDetail AS
   SELECT ua.*, c.MainModule, c.ARBasis,
