@@ -163,7 +163,7 @@ Public Class frmOwnerAccounts
 
             ' The account number of the first current account is passed as the previous account.
             ' If there is no current account, it is not set.
-            For Each r As DataGridViewRow In dgAccounts.Rows
+            For Each r As DataGridViewRow In dgAccounts.AllRows
                 Dim ua As UnitAccount = r.Tag
                 If ua.IsCurrent Then
                     fUA.PrevAccountNumber = ua.AccountNumber
@@ -177,9 +177,9 @@ Public Class frmOwnerAccounts
                 ' The reload reselected the previously selected row. This loop moves gCore to the
                 ' new account by ID and raises the event. If the new account is not in the grid,
                 ' for example a hidden prior account, nothing changes.
-                For i As Integer = 0 To dgAccounts.Rows.Count - 1
-                    If CType(dgAccounts.Rows(i).Tag, UnitAccount).ID = uaID Then
-                        gCore.CurrentUnitAccount = dgAccounts.Rows(i).Tag
+                For i As Integer = 0 To dgAccounts.AllRows.Count - 1
+                    If CType(dgAccounts.AllRows(i).Tag, UnitAccount).ID = uaID Then
+                        gCore.CurrentUnitAccount = dgAccounts.AllRows(i).Tag
                         RaiseEvent SelectedUnitAccountChanged()
                         Exit For
                     End If
@@ -245,9 +245,9 @@ Public Class frmOwnerAccounts
                 Dim fUA As New frmDXUnitAccountEntry(uad, True, CanEditContacts, False, bIsRentalOwnerAccount, bIsRenterAccount, False)
                 If fUA.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     Call LoadUnitAccounts()
-                    For i As Integer = 0 To dgAccounts.Rows.Count - 1
-                        If CType(dgAccounts.Rows(i).Tag, UnitAccount).ID = UAID Then
-                            gCore.CurrentUnitAccount = dgAccounts.Rows(i).Tag
+                    For i As Integer = 0 To dgAccounts.AllRows.Count - 1
+                        If CType(dgAccounts.AllRows(i).Tag, UnitAccount).ID = UAID Then
+                            gCore.CurrentUnitAccount = dgAccounts.AllRows(i).Tag
                             RaiseEvent SelectedUnitAccountChanged()
                             Exit For
                         End If
@@ -305,7 +305,7 @@ Public Class frmOwnerAccounts
                         ua.Delete(msg)
 
                         ' The row is removed from the grid without reloading the accounts.
-                        dgAccounts.Rows.Remove(dgAccounts.SelectedRows(0))
+                        dgAccounts.RemoveRow(dgAccounts.SelectedRows(0))
 
                     Case Else
                         Exit Sub
@@ -331,7 +331,7 @@ Public Class frmOwnerAccounts
             If dgAccounts.SelectedRows.Count > 0 Then
                 ua = dgAccounts.SelectedRows(0).Tag
             Else
-                For Each r As DataGridViewRow In dgAccounts.Rows
+                For Each r As DataGridViewRow In dgAccounts.AllRows
                     If CType(r.Tag, UnitAccount).IsCurrent Then
                         ua = r.Tag
                         Exit For
@@ -1152,16 +1152,16 @@ Public Class frmOwnerAccounts
     End Sub
 
     ''' <summary>
-    ''' The matching row is selected through CurrentCell. Only rows in the grid are searched, and if
+    ''' The matching row is selected through SelectRow. Only rows in the grid are searched, and if
     ''' no row matches, the selection is unchanged.
     ''' </summary>
     Public Sub SelectUnitAccount(UnitAccountID As Integer)
         LoggingService.MethodTimeLogger.Enter(Reflection.MethodBase.GetCurrentMethod(), "Account Dashboard.Owner Accounts", {UnitAccountID}, False)
         Dim sw As Stopwatch = Stopwatch.StartNew()
         Try
-            For Each r As DataGridViewRow In dgAccounts.Rows
+            For Each r As DataGridViewRow In dgAccounts.AllRows
                 If UnitAccountID = CType(r.Tag, UnitAccount).ID Then
-                    dgAccounts.CurrentCell = r.Cells(0)
+                    dgAccounts.SelectRow(r)
                     Exit For
                 End If
             Next
@@ -1409,7 +1409,7 @@ Public Class frmOwnerAccounts
             If dgAccounts.SelectedRows.Count > 0 Then
                 ua = dgAccounts.SelectedRows(0).Tag
             Else
-                For Each r As DataGridViewRow In dgAccounts.Rows
+                For Each r As DataGridViewRow In dgAccounts.AllRows
                     If CType(r.Tag, UnitAccount).IsCurrent Then
                         ua = r.Tag
                         Exit For

@@ -30,4 +30,26 @@ Public Class Issue32OwnerAccountsTests
                     End Using
                 End Sub)
     End Sub
+
+    ' A new account of the third home, without activity, picked as a search result picks it
+    ' (SelectUnitAccount) and deleted (Yes): it leaves the list, the home's own account stays.
+    <Fact>
+    Public Sub DeletedAccount_LeavesTheList()
+        Dim msg As String = ""
+        Dim ua As New Common_Objects.UnitAccount With {.ClientID = 1, .UnitID = 3, .GroupID = 1, .AccountNumber = "WCH-0099", .StartDate = #1/1/2020#, .IsCurrent = True}
+        Assert.True(ua.Save(msg), msg)
+        Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(New Common_Objects.Client(Caliber.Globals.DT.ConnectionString, Caliber.Globals.DT.URL, Caliber.Globals.DT.ConnectionType, 1) With {.ClientID = 1, .Name = "Willow Creek HOA"})
+        Caliber.Globals.gCore.CurrentUnit = New Common_Objects.Unit(3)
+        Sta.Run(Sub()
+                    Using f As New frmOwnerAccounts(), answerer As New Timer With {.Interval = 200, .Enabled = True}
+                        AddHandler answerer.Tick, Sub() Array.ForEach(Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Modal).ToArray(), Sub(d) d.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Yes").PerformClick())
+                        f.SelectUnit(False, False)
+                        f.SelectUnitAccount(ua.ID)
+                        Assert.Equal("WCH-0099", f.CurrentUnitAccount.AccountNumber)
+                        f.GetType().GetMethod("bbiDelete_ItemClick", Any).Invoke(f, {Nothing, Nothing})
+                        Dim grid As ControlsLib.DJDataGridView = f.GetType().GetProperty("dgAccounts", Any).GetValue(f)
+                        Assert.Equal({"WCH-0003"}, grid.AllRows.Select(Function(r) CType(r.Tag, Common_Objects.UnitAccount).AccountNumber))
+                    End Using
+                End Sub)
+    End Sub
 End Class
