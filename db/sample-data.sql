@@ -1044,3 +1044,6 @@ WHERE c.ClientCode = 'LPM' AND p.PostingCode = 'MGMT' AND i.Name = 'Monthly mana
 INSERT INTO Vendors (CompanyName, VendorCode, Address1, City, State, Zip, Country, Phone, Email, PrimaryContactName, CorporateAccountingPayee)
 SELECT 'Lakeside Property Management', 'LPM', '100 Harbor Way', 'Springfield', 'OR', '97477', 'USA', '555-0100', 'billing@lakeside.example.com', 'Maria Lopez', true
 WHERE NOT EXISTS (SELECT 1 FROM Vendors WHERE CorporateAccountingPayee);
+-- Owner account's Web Access page (issue 32, helper h15): a final notice bars the owner's web login, so Tom Baker's
+-- account (WCH-0003, at that stage) shows web login not authorized.
+UPDATE DelinquencyStages SET DoNotAllowWebLogin = true WHERE StageCode = 'FIN';

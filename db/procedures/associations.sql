@@ -540,6 +540,14 @@ RETURNS SETOF UnitAccounts LANGUAGE sql STABLE AS $$
   ORDER BY ua.IsCurrent DESC, ua.StartDate DESC NULLS LAST, ua.UnitAccountID DESC
 $$;
 
+-- frmDXUnitAccountEntry: "SELECT dbo.udfGetUnitAccountDelinquencyDoNotAllowWebLoginUnitAccountID(<UnitAccountID>)" -> whether an
+-- open delinquency of the account stands at a stage that bars the owner's web login.
+CREATE OR REPLACE FUNCTION udfGetUnitAccountDelinquencyDoNotAllowWebLoginUnitAccountID(UnitAccountID integer)
+RETURNS boolean LANGUAGE sql STABLE AS $$
+  SELECT EXISTS (SELECT 1 FROM Delinquencies d JOIN DelinquencyStages s ON s.StageID = d.StageID
+    WHERE d.UnitAccountID = $1 AND COALESCE(d.Closed, 0) = 0 AND NOT COALESCE(d.IsDeleted, false) AND COALESCE(s.DoNotAllowWebLogin, false))
+$$;
+
 -- frmOwnerAccounts: the account's contacts and whether each is owner, occupant or third party.
 CREATE OR REPLACE FUNCTION GetLinkContactToUnitAccountForOwnerOccupantStatus(UnitAccountID integer)
 RETURNS TABLE (ContactID integer, IsOwner boolean, IsOccupant boolean, Is3rdParty boolean, IsPrimary boolean)

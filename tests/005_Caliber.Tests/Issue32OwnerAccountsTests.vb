@@ -52,4 +52,25 @@ Public Class Issue32OwnerAccountsTests
                     End Using
                 End Sub)
     End Sub
+
+    ' The third home's account (WCH-0003, at a final notice that bars web login), View: its Web Access page says so.
+    <Fact>
+    Public Sub ViewedAccount_ShowsWebLoginBarredByItsDelinquency()
+        Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(New Common_Objects.Client(Caliber.Globals.DT.ConnectionString, Caliber.Globals.DT.URL, Caliber.Globals.DT.ConnectionType, 1) With {.ClientID = 1, .Name = "Willow Creek HOA"})
+        Caliber.Globals.gCore.CurrentUnit = New Common_Objects.Unit(3)
+        Dim status As String = ""
+        Sta.Run(Sub()
+                    Using f As New frmOwnerAccounts(), reader As New Timer With {.Interval = 200, .Enabled = True}
+                        AddHandler reader.Tick, Sub()
+                                                    For Each d In Application.OpenForms.OfType(Of frmDXUnitAccountEntry)().ToArray()
+                                                        status = CType(d.GetType().GetProperty("lblLoginStatus", Any).GetValue(d), Control).Text
+                                                        d.Close()
+                                                    Next
+                                                End Sub
+                        f.SelectUnit(False, False)
+                        f.GetType().GetMethod("bbiView_ItemClick", Any).Invoke(f, {Nothing, Nothing})
+                    End Using
+                End Sub)
+        Assert.Equal("Web Login is NOT authorized", status)
+    End Sub
 End Class
