@@ -25,6 +25,8 @@ Public Class Issue33DockTabTests
     Public Sub TheNotesTab_ShowsTheNotesPanel_WhenClicked()
         Sta.Run(Sub()
                     Caliber.Globals.fMain = New Caliber.frmMain()
+                    ' The main window's dashboard host, as after the login: the dashboard's load sets its tool window menu items, whose handlers reach it.
+                    GetType(Caliber.frmMain).GetProperty("mAdmin", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Caliber.Globals.fMain, New Caliber.ucAdmin())
                     Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(New Common_Objects.Client(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1) With {.ClientID = 1})
                     Caliber.Globals.gCore.CurrentUnitAccount = Common_Objects.CommonFunctions.LoadUnitAccount(2)
                     Using host As New Form With {.Width = 1280, .Height = 800}, dashboard As New Caliber.ucAcct With {.Dock = DockStyle.Fill},

@@ -17,6 +17,12 @@ Public Module Sta
                                               ' each control made would install it again in place of this one.)
                                               WindowsFormsSynchronizationContext.AutoInstall = False
                                               Threading.SynchronizationContext.SetSynchronizationContext(New ThreadContext())
+                                              ' The program's My.Application (one for each thread, made here first) takes an exception in a window's
+                                              ' handler to its crash dialog and restart: in a test run the dialog waits on a window of an earlier
+                                              ' test's ended thread (the run hangs) or the runner starts anew. Mono's one handler list is left to
+                                              ' this thread, where the exception fails the test.
+                                              Dim app As Caliber.My.MyApplication = Caliber.My.MyProject.Application
+                                              GetType(Application).GetField("ThreadException", BindingFlags.NonPublic Or BindingFlags.Static)?.SetValue(Nothing, New Threading.ThreadExceptionEventHandler(Sub(s, e) failure = If(failure, e.Exception)))
                                               body()
                                           Catch ex As Exception
                                               failure = ex
