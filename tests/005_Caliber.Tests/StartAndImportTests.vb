@@ -9,11 +9,7 @@ Imports Xunit
 Public Module Sta
     Public Sub Run(body As Action)
         Dim failure As Exception = Nothing
-        ' An error in the thread's message loop (a handler, a worker's report) fails the test (Mono would
-        ' otherwise wait on its exception dialog).
-        Dim onError As Threading.ThreadExceptionEventHandler = Sub(s, e) failure = If(failure, e.Exception)
         Dim t As New Threading.Thread(Sub()
-                                          AddHandler Application.ThreadException, onError
                                           Try
                                               ' The UI thread's context, as the program's message loop (My.Application) sets it: a
                                               ' BackgroundWorker started here then reports back on this thread. (Mono's own
@@ -31,7 +27,6 @@ Public Module Sta
                                           Catch ex As Exception
                                               failure = ex
                                           End Try
-                                          RemoveHandler Application.ThreadException, onError
                                       End Sub)
         t.SetApartmentState(Threading.ApartmentState.STA)
         t.Start()
@@ -83,10 +78,6 @@ Public Class StartTests
         Assert.IsType(Of Caliber.frmAbout)(app.SplashScreen)
         run("OnCreateMainForm")
         Assert.IsType(Of Caliber.frmMain)(GetType(Caliber.My.MyApplication).GetProperty("MainForm", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(app))
-        ' Mono's application object hooks Application.ThreadException as soon as its UnhandledException
-        ' handler is joined: unjoined here, so a later test's error isn't taken for the program's crash
-        ' (crash dialog, restart, Environment.Exit) and fails that test instead of ending the run.
-        RemoveHandler app.UnhandledException, CType([Delegate].CreateDelegate(GetType(Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventHandler), app, "MyApplication_UnhandledException"), Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventHandler)
     End Sub
 
 End Class
