@@ -222,11 +222,11 @@ LANGUAGE sql AS $$
   WHERE VendorCreditApplications.InvoiceID = $1 AND NOT VendorCreditApplications.IsDeleted
 $$;
 
--- Invoice.Void: "[VoidMaintenanceCompanyInvoice]" @InvoiceID: the management company's billing of
--- that invoice (its AR charge) no longer stands.
+-- Invoice.Void: "[VoidMaintenanceCompanyInvoice]" @InvoiceID: the maintenance company's invoice entered as
+-- that invoice no longer stands (the corporate AR charge billed on it is reversed by its callers).
 CREATE OR REPLACE FUNCTION VoidMaintenanceCompanyInvoice(InvoiceID integer) RETURNS void
 LANGUAGE sql AS $$
-  UPDATE ARTransactions SET Reversed = true, LastModified = LOCALTIMESTAMP WHERE RefundInvoiceID = $1 AND NOT Refund AND NOT Reversed
+  UPDATE MaintenanceCompanyInvoices SET IsDeleted = true WHERE CaliberInvoiceID = $1 AND NOT IsDeleted
 $$;
 
 -- Invoice.Void, OldWrapper: "EXEC [LoadRefundARTransaction] <InvoiceID>" -> the AR transaction the
