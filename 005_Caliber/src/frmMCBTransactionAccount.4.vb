@@ -31,9 +31,9 @@ Partial Public Class frmMCBTransactionAccount
             mAllVisibles.Add(True)
             mAllCustomColors.Add(custombackcolor)
 
-            ' Refund rows go only into the all-rows set unless ShowReversal is set, so the
-            ' filtered view hides refunds by default.
-            If art.Refund = False OrElse art.ShowReversal = True Then
+            ' Reversed and reversing rows go only into the all-rows set unless ShowReversal is
+            ' set, so the filtered view hides reversals by default.
+            If art.IsReversed() = False OrElse art.ShowReversal = True Then
                 ArtRow = mHiddenRowsSource.NewRow
                 ArtRow.Item("Posting Date") = art.PostingDate
                 ArtRow.Item("Description") = art.Description

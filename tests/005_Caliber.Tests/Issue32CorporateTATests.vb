@@ -93,4 +93,22 @@ Public Class Issue32CorporateTATests
         Assert.Equal(-300D, CDec(Scalar("SELECT Amount FROM ARTransactions WHERE ReversalID = " & chargeID)))
         Assert.Contains(-300D, listed)
     End Sub
+
+    ' Show Reversals: with the button up, a reversed charge and its reversal leave the grid; pressed, they come back.
+    <Fact>
+    Public Sub ShowReversals_HidesAReversedChargeAndItsReversalUntilPressed()
+        Dim hidden As New List(Of String), all As New List(Of String)
+        WithAccountForm(Sub(f)
+                            ClickOnRow(f, Shown(f).FindIndex(Function(t) t.ARTransactions(0).Description = "February management fee"), "ReverseEntryToolStripMenuItem_Click")
+                            hidden.AddRange(Shown(f).Select(Function(t) t.ARTransactions(0).Description))
+                            CObj(f.GetType().GetProperty("tsbShowReversals", Flags).GetValue(f)).Down = True
+                            f.GetType().GetMethod("tsbShowReversals_Click", Flags).Invoke(f, {f, EventArgs.Empty})
+                            all.AddRange(Shown(f).Select(Function(t) t.ARTransactions(0).Description))
+                        End Sub)
+        Assert.DoesNotContain("February management fee", hidden)
+        Assert.DoesNotContain("REVERSAL - [February management fee]", hidden)
+        Assert.Contains("January management fee", hidden)
+        Assert.Contains("February management fee", all)
+        Assert.Contains("REVERSAL - [February management fee]", all)
+    End Sub
 End Class
