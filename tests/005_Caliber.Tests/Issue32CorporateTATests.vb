@@ -80,6 +80,7 @@ Public Class Issue32CorporateTATests
         Assert.True(mDB.Data.ExecuteSQL("INSERT INTO Invoices (ClientID, PayeeType, PayeeID, InvoiceNumber, InvoiceDate, PostingDate, Amount, PaymentTypeID) " &
                                         "SELECT 2, 14, VendorID, 'MGMT-0301', '2026-03-01', '2026-03-01', 300, 1 FROM Vendors WHERE CorporateAccountingPayee LIMIT 1", er), er)
         Dim invoiceID As Integer = Scalar("SELECT InvoiceID FROM Invoices WHERE InvoiceNumber = 'MGMT-0301'")
+        Assert.True(mDB.Data.ExecuteSQL("INSERT INTO InvoiceLineItems (InvoiceID, Description, Amount, Quantity) VALUES (" & invoiceID & ", 'March management fee', 300, 1)", er), er)
         Assert.True(mDB.Data.ExecuteSQL("INSERT INTO ARTransactions (ClientID, UnitAccountID, TAcctID, PostingCodeID, PostingDate, Amount, Description, RefundInvoiceID, CCID, DebitAccountID, CreditAccountID) " &
                                         "SELECT ClientID, UnitAccountID, TAcctID, PostingCodeID, '2026-03-01', 300, 'March management fee', " & invoiceID & ", CCID, DebitAccountID, CreditAccountID " &
                                         "FROM ARTransactions WHERE Description = 'February management fee'", er), er)
@@ -90,6 +91,7 @@ Public Class Issue32CorporateTATests
                             listed.AddRange(Shown(f).Select(Function(t) t.Amount))
                         End Sub)
         Assert.True(CBool(Scalar("SELECT Voided FROM Invoices WHERE InvoiceID = " & invoiceID)))
+        Assert.Equal(300D, CDec(Scalar("SELECT Amount FROM Invoices WHERE InvoiceID = " & invoiceID)))
         Assert.Equal(-300D, CDec(Scalar("SELECT Amount FROM ARTransactions WHERE ReversalID = " & chargeID)))
         Assert.Contains(-300D, listed)
     End Sub

@@ -104,6 +104,15 @@ namespace MCBClasses.MCBTransactions
             {
                 DataRow dr = ds.Tables["Inv"].Rows[0];
                 _invoiceModel = new Invoice(dr, connectionString, webServiceUrl, connectionType, userId);
+                // With its lines, as Save (on a void) sets the invoice's amount to their sum.
+                if (!ldt.SelectFill($@"EXEC LoadInvoiceLineItems {RefundInvoiceID.ToString()}", "ILI", ref ds, ref ermsg))
+                {
+                    throw new DataException(ermsg);
+                }
+                foreach (DataRow line in ds.Tables["ILI"].Rows)
+                {
+                    _invoiceModel.LineItems.Add(new InvoiceLineItem(connectionString, webServiceUrl, connectionType, userId, line));
+                }
             }
         }
 
