@@ -449,6 +449,8 @@ Public Class ucCompany
     ''' </summary>
     Public Sub LoadForm()
         Me.HideLinkLabels()
+        ' The current client here is the accounting corporation: the tool windows and the billing run load for it.
+        If Me.mclient IsNot Nothing Then Globals.gCore.SetCurrentDataHierarchyObjects(Me.mclient)
 
         Me.CheckRolePropertiesForToolboxes()
 
@@ -1109,7 +1111,7 @@ Public Class ucCompany
             End If
         Next
         Dim mclient As Common_Objects.Client
-        'Set the "CurrentClient" to the Accounting corporation; otherwise, since the NULL, o.cOrgID will be given instead of GET_COMPANY_ACCOUNTING_ORG_ID_, and will cause loading issues in some child forms (E.G: frmPostingCodes...)
+        'The "CurrentClient" is the Accounting corporation (LoadForm sets it); otherwise, since the NULL, o.cOrgID will be given instead of GET_COMPANY_ACCOUNTING_ORG_ID_, and will cause loading issues in some child forms (E.G: frmPostingCodes...)
         mclient = Globals.gCore.GetCorporateAccountingClient
         If Not mclient Is Nothing Then
 
