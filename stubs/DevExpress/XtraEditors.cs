@@ -880,6 +880,9 @@ namespace DevExpress.XtraEditors
         public AppearanceObject Appearance { get; } = new AppearanceObject();
         /// <summary>On a suite form, by the thread of the form's window, as .NET answers it (see XtraForm.Invoke).</summary>
         public new bool InvokeRequired => FindForm() is XtraForm f && f.IsHandleCreated ? f.OffWindowThread : base.InvokeRequired;
+        /// <summary>Marshals by the same answer, so a call that asks InvokeRequired and Invokes itself runs once on the form's thread.</summary>
+        public new object Invoke(Delegate method) => Invoke(method, null);
+        public new object Invoke(Delegate method, params object[] args) => FindForm() is XtraForm f && f.OffWindowThread ? f.Invoke(method, args) : base.Invoke(method, args);
     }
 
     /// <summary>Message boxes; shown by the WinForms MessageBox.</summary>
