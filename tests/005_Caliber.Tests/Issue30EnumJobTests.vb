@@ -100,6 +100,30 @@ Public Class Issue30EnumJobTests
                 End Sub)
     End Sub
 
+    ' The rental client's group (Harbor View Units) opens its dashboard on the main window, a suite form: the
+    ' worker loads the tool windows through their own Invoke, each once (it nested without end).
+    <Fact>
+    Public Sub RentalGroup_OpensItsDashboard_WithItsUnits()
+        Sta.Run(Sub()
+                    Caliber.Globals.fMain = New Caliber.frmMain()
+                    Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+                    Using tv As New Caliber.frmDXMainTreeView(), host As New DevExpress.XtraEditors.XtraForm(), closer As New Timer With {.Interval = 1000, .Enabled = True}
+                        AddHandler closer.Tick, Sub() Array.ForEach(Application.OpenForms.OfType(Of Common_Objects.frmStatus)().Where(Function(d) d.Visible).ToArray(), Sub(d) d.Close())
+                        tv.uAdmin = New Caliber.ucAdmin()
+                        host.Controls.Add(tv.uAdmin)
+                        host.Show()
+                        GetType(Caliber.frmMain).GetProperty("mAdmin", Any).SetValue(Caliber.Globals.fMain, tv.uAdmin)
+                        tv.LoadControl()
+                        Dim rental = Field(Of DevExpress.XtraTreeList.TreeList)(tv, "tvMain").Nodes(0).Nodes(1)
+                        rental.Expanded = True
+                        Field(Of DevExpress.XtraTreeList.TreeList)(tv, "tvMain").FocusedNode = rental.Nodes.Cast(Of TreeListNode)().First(Function(n) TypeOf n.Tag Is Common_Objects.Group)
+                        Dim dashboard = Assert.IsType(Of Caliber.ucRentalGrp)(Caliber.Globals.gCore.CurrentDashboard)
+                        Sta.WaitForToolWindowWorkers(dashboard)
+                        Assert.Equal({"101 - 8 Harbor View Dr", "102 - 8 Harbor View Dr"}, Caliber.Globals.gCore.CurrentGroup.AllUnits.Cast(Of Object)().Select(Function(u) u.ToString()).ToArray())
+                    End Using
+                End Sub)
+    End Sub
+
     ' Remit Funds to Rental Owners lists the rental client (by division: the company, then the
     ' clients of no division) with its group, and not the association.
     <Fact>
