@@ -544,8 +544,8 @@ $$;
 -- open delinquency of the account stands at a stage that bars the owner's web login.
 CREATE OR REPLACE FUNCTION udfGetUnitAccountDelinquencyDoNotAllowWebLoginUnitAccountID(UnitAccountID integer)
 RETURNS boolean LANGUAGE sql STABLE AS $$
-  SELECT EXISTS (SELECT 1 FROM Delinquencies d JOIN DelinquencyStages s ON s.StageID = d.StageID
-    WHERE d.UnitAccountID = $1 AND COALESCE(d.Closed, 0) = 0 AND NOT COALESCE(d.IsDeleted, false) AND COALESCE(s.DoNotAllowWebLogin, false))
+  SELECT EXISTS (SELECT 1 FROM LoadDelinquencyOpenProcesses(0, $1) d JOIN DelinquencyStages s ON s.StageID = d.StageID
+    WHERE COALESCE(s.DoNotAllowWebLogin, false))
 $$;
 
 -- frmOwnerAccounts: the account's contacts and whether each is owner, occupant or third party.

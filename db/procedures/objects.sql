@@ -330,11 +330,11 @@ CREATE VIEW PostingCodeDetail AS
 
 -- Client.LoadPostingCodes and the AR screens: "EXEC LoadPostingCodes <ClientID>" -> the client's codes
 -- and the shared ones (ClientID 0), by precedence; ClientID -2 (frmMCBRunBilling) stands for the company's
--- accounting org: the corporate accounting client's codes (MainModule 5, as LoadCorporateClient).
+-- accounting org: the codes of the corporate accounting client (LoadCorporateClient).
 CREATE OR REPLACE FUNCTION LoadPostingCodes(p_ClientID integer) RETURNS SETOF PostingCodeDetail
 LANGUAGE sql STABLE AS $$
   SELECT * FROM PostingCodeDetail pc WHERE NOT coalesce(pc.IsDeleted, false) AND (pc.ClientID = $1 OR coalesce(pc.ClientID, 0) = 0
-    OR $1 = -2 AND pc.ClientID = (SELECT c.ClientID FROM Clients c WHERE c.MainModule = 5 AND NOT c.IsDeleted ORDER BY c.ClientID LIMIT 1))
+    OR $1 = -2 AND pc.ClientID = (SELECT c.ClientID FROM LoadCorporateClient() c))
   ORDER BY pc.Precedence, pc.PostingCode
 $$;
 
