@@ -994,11 +994,8 @@ CREATE OR REPLACE FUNCTION LoadChildClients(p_ObjectType integer, p_ObjectID int
 RETURNS TABLE (ClientID integer, ClientName varchar, DivisionID integer, ParentID integer, ParentType integer, Inactive boolean, Children integer,
                GroupChildren integer)
 LANGUAGE sql AS $$
-  SELECT c.ClientID, c.ClientName::varchar, c.DivisionID, c.ParentID, c.ParentType, COALESCE(c.InActive, false),
-         ((SELECT count(*) FROM Clients x WHERE x.ParentType = 1 AND x.ParentID = c.ClientID AND NOT COALESCE(x.IsDeleted, false))
-          + (SELECT count(*) FROM Groups g WHERE g.ClientID = c.ClientID AND NOT COALESCE(g.IsDeleted, false)))::integer,
-         (SELECT count(*) FROM Groups g WHERE g.ClientID = c.ClientID AND NOT COALESCE(g.IsDeleted, false))::integer
-  FROM Clients c
+  SELECT c.ClientID, c.ClientName::varchar, c.DivisionID, c.ParentID, c.ParentType, COALESCE(c.InActive, false), c.Children, c.GroupChildren
+  FROM ClientDetail c
   WHERE NOT COALESCE(c.IsDeleted, false) AND COALESCE(c.ParentType, 0) = p_ObjectType AND COALESCE(c.ParentID, 0) = p_ObjectID
   ORDER BY c.ClientName;
 $$;

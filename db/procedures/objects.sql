@@ -8,7 +8,7 @@
 
 -- A client with the names its loads join in (manager, unit and common area counts, the master AP GL
 -- setting, IsRentalClient: the client's main module; Children and GroupChildren, the sub-clients and groups under it and how
--- many of those are groups, as LoadChildClients counts them for the templates tree):
+-- many of those are groups, which LoadChildClients lists for the templates tree):
 -- the row that Client's constructor and LoadFull read.
 DROP VIEW IF EXISTS ClientDetail CASCADE;
 CREATE VIEW ClientDetail AS
