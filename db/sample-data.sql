@@ -1038,12 +1038,9 @@ UPDATE MCBBillingItems i SET GLAccountID = a.AccountID FROM Accounts a
 WHERE a.ClientID = i.ClientID AND a.AccountNumber = '5300' AND i.Name = 'Monthly management fee';
 -- Corporate transaction account (issue 32, point 13, helper h11): an entry of Harbor View Rentals' corporate transaction
 -- account posted to the client AP takes the association's billing item of the entry's posting code (ApPostingCodeId: the
--- corporate client's MGMT) and bills the corporate accounting payee, the management company as a vendor (one, if none).
+-- corporate client's MGMT) and bills the corporate accounting payee (the management company as a vendor, above).
 UPDATE MCBBillingItems i SET ApPostingCodeId = p.PostingCodeID FROM PostingCodes p JOIN Clients c ON c.ClientID = p.ClientID
 WHERE c.ClientCode = 'LPM' AND p.PostingCode = 'MGMT' AND i.Name = 'Monthly management fee';
-INSERT INTO Vendors (CompanyName, VendorCode, Address1, City, State, Zip, Country, Phone, Email, PrimaryContactName, CorporateAccountingPayee)
-SELECT 'Lakeside Property Management', 'LPM', '100 Harbor Way', 'Springfield', 'OR', '97477', 'USA', '555-0100', 'billing@lakeside.example.com', 'Maria Lopez', true
-WHERE NOT EXISTS (SELECT 1 FROM Vendors WHERE CorporateAccountingPayee);
 -- Owner account's Web Access page (issue 32, helper h15): a final notice bars the owner's web login, so Tom Baker's
 -- account (WCH-0003, at that stage) shows web login not authorized.
 UPDATE DelinquencyStages SET DoNotAllowWebLogin = true WHERE StageCode = 'FIN';
