@@ -11,16 +11,12 @@ if [ ! -f "$key/values.xml" ]; then
   printf '<values>\n<value name="Install"\ntype="int">1</value>\n</values>\n' > "$key/values.xml"
 fi
 eval "$(bash db/setup.sh sample)"
-# SendGrid's service is not here: where SENDGRID_HOST names none, its stand-in (stubs/SendGrid) serves the mail
-# send and the bounce report's events (app.config sendGridEventsAPI) at localhost:5090, and stops with the program.
+# The stand-in services (005_Caliber/services.sh: SendGrid ...) start here and stop with the program.
 appdata="${XDG_CONFIG_HOME:-$HOME/.config}/Caliber"
-if [ -z "${SENDGRID_HOST:-}" ]; then
-  mkdir -p "$appdata"
-  mono stubs/SendGrid/bin/Debug/SendGridStandIn.exe http://localhost:5090/ "$appdata/sendgrid-mail.jsonl" & sendgrid=$!
-  trap 'kill $sendgrid' EXIT
-fi
+eval "$(bash 005_Caliber/services.sh start)"
+trap 'bash 005_Caliber/services.sh stop' EXIT
 # Every outside service the program calls is on this machine (the README's settings table).
-export SENDGRID_HOST="${SENDGRID_HOST:-http://localhost:5090}" CALIBER_HOADTS_URL="${CALIBER_HOADTS_URL:-http://localhost/hoadts/HOADTS.asmx}" \
+export CALIBER_HOADTS_URL="${CALIBER_HOADTS_URL:-http://localhost/hoadts/HOADTS.asmx}" \
   CALIBER_ALLIANCE_API_URL="${CALIBER_ALLIANCE_API_URL:-http://localhost/alliance/}"
 # The update check at each start reads update-urls.json (UpdateUrls.FilePath: Caliber/update-urls.json in
 # the user's application data, $XDG_CONFIG_HOME or ~/.config under Mono). Where the user has none, it gets
