@@ -20,11 +20,9 @@ Public Class BatchJobTests
         Dim id As Integer = 0, er As String = ""
         Assert.True(BelteLin.Globals.GetNextBatchID(5, "Billing", #12/15/2026 2:04:39 AM#, "", mDB.Data, id, er), er)
         Assert.True(id > 0)
-        Dim ds As New DataSet
-        Assert.True(mDB.Data.SelectFill("EXEC GetBatchFromID " & id, "B", ds, er), er)
-        Dim b As New Caliber.Batch(ds.Tables("B").Rows(0))
-        Assert.Equal({"Billing", "Billing"}, {b.BatchType, b.BatchDescription})
-        Assert.Equal(#12/15/2026 2:04:39 AM#, b.BatchDate)
+        Dim b As DataRow = mDB.Read("SELECT t.BatchType, b.BatchDescription, b.BatchDate FROM Batch b JOIN BatchTypes t ON t.BatchTypeID = b.BatchTypeID WHERE b.BatchID = ?", id).Rows(0)
+        Assert.Equal({"Billing", "Billing"}, {CStr(b("BatchType")), CStr(b("BatchDescription"))})
+        Assert.Equal(#12/15/2026 2:04:39 AM#, CDate(b("BatchDate")))
     End Sub
 
     ' The batch viewer's tree and list (frmBVHierarchy.LoadForm, no date range set): the company's batches, newest first.

@@ -72,8 +72,8 @@ Public Class Issue30DepositJobTests
         Assert.True(mDB.Data.SelectFill("SELECT UnitAccountID, RefNumber, Amount, GLTransactionID FROM ARTransactions WHERE PostingDate = CURRENT_DATE ORDER BY UnitAccountID", "AR", ds, er), er)
         Dim ar = ds.Tables("AR").Rows.Cast(Of DataRow)()
         Assert.Equal({"1 2002 -175", "2 1001 -50"}, ar.Select(Function(r) $"{r(0)} {r(1)} {CDec(r(2)):0.##}").ToArray())
-        Assert.True(mDB.Data.SelectFill("SELECT AccountID, Debit, Amount FROM GeneralLedger WHERE TransactionID = " & CInt(ar.First()(3)) & " AND Description LIKE 'Deposit%' ORDER BY AccountID", "GL", ds, er), er)
-        Assert.Equal({"1 True 225", "3 False 225"}, ds.Tables("GL").Rows.Cast(Of DataRow)().Select(Function(r) $"{r(0)} {r(1)} {CDec(r(2)):0.##}").ToArray())
+        Dim gl = mDB.Read("SELECT AccountID, Debit, Amount FROM GeneralLedger WHERE TransactionID = ? AND Description LIKE 'Deposit%' ORDER BY AccountID", CInt(ar.First()(3)))
+        Assert.Equal({"1 True 225", "3 False 225"}, gl.Rows.Cast(Of DataRow)().Select(Function(r) $"{r(0)} {r(1)} {CDec(r(2)):0.##}").ToArray())
     End Sub
 
 End Class

@@ -114,9 +114,15 @@ Public Class Issue30EnumJobTests
                         host.Show()
                         GetType(Caliber.frmMain).GetProperty("mAdmin", Any).SetValue(Caliber.Globals.fMain, tv.uAdmin)
                         tv.LoadControl()
-                        Dim rental = Field(Of DevExpress.XtraTreeList.TreeList)(tv, "tvMain").Nodes(0).Nodes(1)
+                        ' The rental client's node, found by its text once the tree's load has put it there.
+                        Dim tree = Field(Of DevExpress.XtraTreeList.TreeList)(tv, "tvMain"), rental As TreeListNode = Nothing
+                        Dim until As Date = Now.AddSeconds(30)
+                        Do While rental Is Nothing AndAlso Now < until
+                            Application.DoEvents()
+                            rental = tree.GetNodeList().Cast(Of TreeListNode)().FirstOrDefault(Function(n) tree.Columns.Cast(Of DevExpress.XtraTreeList.Columns.TreeListColumn)().Any(Function(k) n.GetDisplayText(k) = "Harbor View Rentals"))
+                        Loop
                         rental.Expanded = True
-                        Field(Of DevExpress.XtraTreeList.TreeList)(tv, "tvMain").FocusedNode = rental.Nodes.Cast(Of TreeListNode)().First(Function(n) TypeOf n.Tag Is Common_Objects.Group)
+                        tree.FocusedNode = rental.Nodes.Cast(Of TreeListNode)().First(Function(n) TypeOf n.Tag Is Common_Objects.Group)
                         Dim dashboard = Assert.IsType(Of Caliber.ucRentalGrp)(Caliber.Globals.gCore.CurrentDashboard)
                         Sta.WaitForToolWindowWorkers(dashboard)
                         Assert.Equal({"101 - 8 Harbor View Dr", "102 - 8 Harbor View Dr"}, Caliber.Globals.gCore.CurrentGroup.AllUnits.Cast(Of Object)().Select(Function(u) u.ToString()).ToArray())

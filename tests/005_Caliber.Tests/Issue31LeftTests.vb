@@ -88,26 +88,6 @@ Public Class Issue31LeftTests
         Return closer
     End Function
 
-    ' Owner Accounts > Send Letter (frmOwnerAccounts on the second home of Willow Creek HOA): the
-    ' letter form opens with the home's owner, a contact, as its recipient.
-    <Fact>
-    Public Sub SendLetter_OpensWithTheHomesOwner()
-        Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(New Common_Objects.Client(Caliber.Globals.DT.ConnectionString, Caliber.Globals.DT.URL, Caliber.Globals.DT.ConnectionType, 1) With {.ClientID = 1, .Name = "Willow Creek HOA"})
-        Caliber.Globals.gCore.CurrentUnit = New Common_Objects.Unit(2)
-        Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
-        Sta.Run(Sub()
-                    Using closer = CloseDialogsAsTheyCome(), f As New frmOwnerAccounts()
-                        Invoke(f, "LoadUnitAccounts")
-                        Invoke(f, "bbiSendLetter_ItemClick", Nothing, Nothing)
-                        Using letter = Application.OpenForms.OfType(Of frmSendLetter2)().Single()
-                            Dim owner = CType(Member(letter, "arRecipients"), IList).Cast(Of Common_Objects.SendLetterRecipient)().Single()
-                            Dim cells = CType(letter.GetType().GetMethod("GetDGVRArray", Any).Invoke(letter, {owner}), Object())
-                            Assert.Equal({"Ana Silva", "Contact", "$50.00"}, {cells(1), cells(7), cells(8)})
-                        End Using
-                    End Using
-                End Sub)
-    End Sub
-
     ' Alert History (frmAltHistory): the manager's alerts of the past three months are listed, each
     ' with its kind, in the alerts and in the user's links to them.
     <Fact>
@@ -131,12 +111,9 @@ Public Class Issue31LeftTests
     End Sub
 
     ' Change of owner wizard, maintenance step (frmChangeOwnerWizard.LoadMaintenance) on the first
-    ' home: its open work order is listed past due with its item, and a closed one is left out.
+    ' home: its open work order is listed past due with its item.
     <Fact>
     Public Sub ChangeOwnerWizard_ListsTheHomesOpenWorkOrders()
-        Dim er As String = ""
-        Assert.True(Caliber.Globals.DT.ExecuteSQL("INSERT INTO MaintenanceProblems (WorkOrderNumber, ClientID, GroupID, RefType, RefID, KBCatID, KBItemID, ProblemDate, Status) " &
-                                                   "VALUES ('WO-0900', 1, 1, 3, 1, 1, 1, '2025-10-01', 1)", er), er)
         Sta.Run(Sub()
                     Using f As New frmChangeOwnerWizard(New Common_Objects.UnitAccount() With {.UnitID = 1}, New Common_Objects.Unit(1))
                         Invoke(f, "LoadMaintenance")

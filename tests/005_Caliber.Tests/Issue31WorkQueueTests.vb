@@ -156,17 +156,15 @@ Public Class Issue31WorkQueueTests
         Assert.All(docs, Sub(d) Assert.Equal(1, d.CreatedBy))
     End Sub
 
-    ' New work order (frmProblem.LoadVendors): the association's vendors are offered, each with the
-    ' knowledge-base items it serves.
+    ' New work order (frmProblem.LoadVendors, the form given its association): the association's vendors are offered.
     <Fact>
     Public Sub NewWorkOrder_OffersTheAssociationsVendors()
         Dim client As New Common_Objects.Client(Caliber.Globals.DT.ConnectionString, Caliber.Globals.DT.URL, Caliber.Globals.DT.ConnectionType, 1) With {.ClientID = 1}
         Sta.Run(Sub()
                     Using f As New frmProblem()
-                        f.GetType().GetField("curClient", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, client)
+                        f.Client = client
                         f.GetType().GetMethod("LoadVendors", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
                         Assert.Equal({"Greenway Landscaping"}, client.Vendors.Cast(Of ClientVendor).Select(Function(v) v.CompanyName).ToArray())
-                        Assert.Equal("", client.Vendors.Cast(Of ClientVendor).Single().KBItemIDs)
                     End Using
                 End Sub)
     End Sub

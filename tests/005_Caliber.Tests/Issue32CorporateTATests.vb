@@ -30,7 +30,7 @@ Public Class Issue32CorporateTATests
     End Function
 
     ' The account's form with its transactions loaded (as its Load does), run on a UI thread whose message boxes are answered
-    ' with their default button and whose date-and-reason dialogs are filled in.
+    ' with their default button, whose date-and-reason dialogs are filled in and whose new entry is a 300 MGMT charge.
     Private Sub WithAccountForm(body As Action(Of Caliber.frmMCBTransactionAccount))
         Dim tacct As New Common_Objects.TransactionAccount With {.TAcctID = CInt(Scalar("SELECT TAcctID FROM TransactionAccounts WHERE SystemTAcctID = 'MGMTFEE'"))}
         Sta.Run(Sub()
@@ -42,9 +42,19 @@ Public Class Issue32CorporateTATests
                                 m.Tag = "answered"
                                 reason(0).Text = "Billed in error"
                                 Dim day As Object = m.Controls.Find("dtpPostingDate", True)(0)
-                                day.Value = #3/15/2026#
+                                day.Value = Today
                                 day.Checked = True
                                 m.BeginInvoke(New Action(AddressOf CType(m.Controls.Find(If(void, "btnContinue", "btnSave"), True)(0), Button).PerformClick))
+                            ElseIf TypeOf m Is Caliber.frmMCBAREntry Then
+                                m.Tag = "answered"
+                                m.Controls.Find("cboPostingCodes", True)(0).Text = "MGMT"
+                                m.Controls.Find("txtAmount", True)(0).Text = "300"
+                                m.Controls.Find("txtDescription", True)(0).Text = "March management fee"
+                                m.Controls.Find("cmbCostCenter", True)(0).Text = "1-Corporate"
+                                m.BeginInvoke(New Action(AddressOf CType(m.Controls.Find("btnSaveExit", True)(0), Button).PerformClick))
+                            ElseIf TypeOf m Is Caliber.frmMCBBilllingItemByPostingCode Then
+                                m.Tag = "answered"
+                                m.DialogResult = DialogResult.OK
                             ElseIf m.AcceptButton IsNot Nothing Then
                                 m.Tag = "answered"
                                 m.AcceptButton.PerformClick()
@@ -76,23 +86,19 @@ Public Class Issue32CorporateTATests
     ' listed in the account.
     <Fact>
     Public Sub VoidTransaction_VoidsTheInvoiceAndReversesItsCharge()
-        Dim er As String = ""
-        Assert.True(mDB.Data.ExecuteSQL("INSERT INTO Invoices (ClientID, PayeeType, PayeeID, InvoiceNumber, InvoiceDate, PostingDate, Amount, PaymentTypeID) " &
-                                        "SELECT 2, 14, VendorID, 'MGMT-0301', '2026-03-01', '2026-03-01', 300, 1 FROM Vendors WHERE CorporateAccountingPayee LIMIT 1", er), er)
-        Dim invoiceID As Integer = Scalar("SELECT InvoiceID FROM Invoices WHERE InvoiceNumber = 'MGMT-0301'")
-        Assert.True(mDB.Data.ExecuteSQL("INSERT INTO InvoiceLineItems (InvoiceID, Description, Amount, Quantity) VALUES (" & invoiceID & ", 'March management fee', 300, 1)", er), er)
-        Assert.True(mDB.Data.ExecuteSQL("INSERT INTO ARTransactions (ClientID, UnitAccountID, TAcctID, PostingCodeID, PostingDate, Amount, Description, RefundInvoiceID, CCID, DebitAccountID, CreditAccountID) " &
-                                        "SELECT ClientID, UnitAccountID, TAcctID, PostingCodeID, '2026-03-01', 300, 'March management fee', " & invoiceID & ", CCID, DebitAccountID, CreditAccountID " &
-                                        "FROM ARTransactions WHERE Description = 'February management fee'", er), er)
-        Dim chargeID As Integer = Scalar("SELECT ARTransactionID FROM ARTransactions WHERE RefundInvoiceID = " & invoiceID)
-        Dim listed As New List(Of Decimal)
+        Dim invoiceID As Integer, listed As New List(Of Decimal)
         WithAccountForm(Sub(f)
+                            ' Add New Entry, posted to the client AP: the charge and its invoice to the corporate payee.
+                            f.GetType().GetMethod("AddNewEntryToolStripMenuItem_Click", Flags).Invoke(f, {f, EventArgs.Empty})
+                            f.GetType().GetMethod("LoadTransactionAccount_THREADED", Flags).Invoke(f, Nothing)
+                            invoiceID = Shown(f).Max(Function(t) t.RefundInvoiceID)
                             ClickOnRow(f, Shown(f).FindIndex(Function(t) t.RefundInvoiceID = invoiceID), "VoidEntryToolStripMenuItem_Click")
                             listed.AddRange(Shown(f).Select(Function(t) t.Amount))
                         End Sub)
-        Assert.True(CBool(Scalar("SELECT Voided FROM Invoices WHERE InvoiceID = " & invoiceID)))
-        Assert.Equal(300D, CDec(Scalar("SELECT Amount FROM Invoices WHERE InvoiceID = " & invoiceID)))
-        Assert.Equal(-300D, CDec(Scalar("SELECT Amount FROM ARTransactions WHERE ReversalID = " & chargeID)))
+        Dim invoice As DataRow = mDB.Read("SELECT Voided, Amount FROM Invoices WHERE InvoiceID = ?", invoiceID).Rows(0)
+        Assert.True(CBool(invoice("Voided")))
+        Assert.Equal(300D, CDec(invoice("Amount")))
+        Assert.Equal(-300D, CDec(mDB.Read("SELECT r.Amount FROM ARTransactions r JOIN ARTransactions c ON c.ARTransactionID = r.ReversalID WHERE c.RefundInvoiceID = ?", invoiceID).Rows(0)(0)))
         Assert.Contains(-300D, listed)
     End Sub
 

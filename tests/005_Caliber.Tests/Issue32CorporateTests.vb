@@ -65,7 +65,7 @@ Public Class Issue32CorporateTests
                     closer.Stop()
                 End Sub)
         Assert.Contains("Transaction Recorded", shown)
-        Assert.Equal(900D, CDec(Scalar("SELECT i.Amount FROM ARTransactions a JOIN Invoices i ON i.InvoiceID = a.RefundInvoiceID JOIN Vendors v ON v.VendorID = i.PayeeID " &
-                                       "WHERE a.UnitAccountID = -2 AND a.TAcctID = " & tacct.TAcctID & " AND a.Description = 'March management fee' AND i.ClientID = 2 AND v.CorporateAccountingPayee")))
+        Assert.Equal(900D, CDec(mDB.Read("SELECT i.Amount FROM ARTransactions a JOIN Invoices i ON i.InvoiceID = a.RefundInvoiceID JOIN Vendors v ON v.VendorID = i.PayeeID " &
+                                         "WHERE a.UnitAccountID = -2 AND a.TAcctID = ? AND a.Description = 'March management fee' AND i.ClientID = 2 AND v.CorporateAccountingPayee", tacct.TAcctID).Rows(0)(0)))
     End Sub
 End Class

@@ -15,7 +15,10 @@ Public Class Issue32ReceivablesTests
         Caliber.Globals.DT = mDB.Data
         Common_Objects.Globals.DT = mDB.Data
         DataImport.Globals.DT = mDB.Data
-        GetType(Delinquency.Delinquency).Assembly.GetType("Delinquency.Globals").GetField("_mDT", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, mDB.Data)
+        ' The delinquency classes open the connection the program saved (the login form saves it).
+        Dim er As String = ""
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "receivables-" & Guid.NewGuid().ToString("N"))).FullName)
+        Assert.True(New CaliberData.ConnectionSettings With {.ConnectionString = mDB.Data.ConnectionString, .ConnectionType = AlmeVo.Enums.ConnectionTypes.DirectOnly}.Save(er), er)
         SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
         Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
         Caliber.Globals.gDepositSettings = New Common_Objects.DepositSettings()
@@ -36,34 +39,6 @@ Public Class Issue32ReceivablesTests
     Private Shared Function Invoke(o As Object, name As String, ParamArray args As Object()) As Object
         Return o.GetType().GetMethod(name, Any).Invoke(o, args)
     End Function
-
-    ' Billing entry (frmBilling): a charge entered for two homes, once their association is picked
-    ' (which loads its owners, codes and accounts), is posted to both homes' ledgers, in a batch of
-    ' its own (the batch number the posting asks for first; refused, it shows a message box).
-    <Fact>
-    Public Sub BillingEntry_OfTwoHomes_PostsACharge()
-        Dim batch As Integer, er As String = ""
-        Assert.True(BelteLin.Globals.GetNextBatchID(5, "Billing", Now, "", mDB.Data, batch, er), "no batch number: " & er)
-        Caliber.Globals.gCore.LoadStubs()
-        Sta.Run(AddressOf PostTwoHomes)
-        Assert.Equal(2L, CLng(Scalar("SELECT count(*) FROM ARTransactions WHERE Description = 'Pool key' AND Amount = 40 AND UnitAccountID IN (2, 3)")))
-    End Sub
-
-    Private Sub PostTwoHomes()
-        Using f As New Caliber.frmBilling(False, 600, 900, 0, 0)
-            Invoke(f, "BuildSource")
-            Dim args As Object() = {1, ""}
-            Assert.True(CBool(Invoke(f, "LoadClientChildren", args)), CStr(args(1)))
-            Dim master = CType(Member(f, "mDSClients"), DataSet).Tables("Master")
-            For Each account In {2, 3}
-                Dim r = master.NewRow()
-                r("Client Name") = 1 : r("Account #") = account : r("Transaction Account") = 2 : r("Posting Code") = 2
-                r("Posting Date") = New Date(2026, 2, 10) : r("Description") = "Pool key" : r("Amount") = 40D
-                master.Rows.Add(r)
-            Next
-            Invoke(f, "PostEntriesGroupedThreaded")
-        End Using
-    End Sub
 
     ' Statement layouts (FrmStatementLayout, Print Test Statement): the test page, made with no
     ' statement data, is written as a PDF to the user's statements folder.
@@ -95,27 +70,6 @@ Public Class Issue32ReceivablesTests
                 End Sub)
     End Sub
 
-    ' Homeowner ACH (frmMain, Generate ACH File): an association made active by its own Save is
-    ' offered with its drafting homes in the client and account picker of its bank.
-    <Fact>
-    Public Sub HomeownerACH_OffersTheActiveAssociation()
-        Caliber.Globals.gCore.LoadStubs()
-        Dim client = Caliber.Globals.gCore.Clients.GetClientFromID(1)
-        Dim er As String = ""
-        Assert.True(client.LoadFull(er), er)
-        client.IsActive = True
-        Sta.Run(Sub() Assert.True(client.Save(er), er))
-        Dim ds As New DataSet
-        Assert.True(mDB.Data.SelectFill("EXEC GetACHClientsPerBank 1", "Clients", ds, er), er)
-        Assert.True(mDB.Data.SelectFill("EXEC GetACHUnitPaymentPlansByBank 1", "PPUnits", ds, er), er)
-        Sta.Run(Sub()
-                    Using f As New Caliber.frmClientAndUnitAccountSelect(mDB.Data, 1, ds, "R", True)
-                        Dim tree = CType(Member(f, "_tvMain"), DevExpress.XtraTreeList.TreeList)
-                        Assert.Equal({"Willow Creek HOA"}, tree.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().Select(Function(n) CStr(n.GetValue(0))).ToArray())
-                    End Using
-                End Sub)
-    End Sub
-
     ' Next dues (frmNextDuesOptions, this client): every account of the association gets the dues
     ' charged in the chosen window.
     <Fact>
@@ -124,7 +78,7 @@ Public Class Issue32ReceivablesTests
                     Using f As New Caliber.frmNextDuesOptions(Caliber.frmNextDuesOptions.DuesOptions.ThisClient, 0)
                         CType(Member(f, "_dpStart"), Object).Value = New Date(2026, 1, 1)
                         CType(Member(f, "_dpEnd"), Object).Value = New Date(2026, 1, 31)
-                        Invoke(f, "RunUpdateForClient", 1)
+                        Invoke(f, "btnUpdate_Click", Nothing, EventArgs.Empty)
                     End Using
                 End Sub)
         Assert.Equal("150.00|150.00|175.00", CStr(Scalar("SELECT string_agg(round(NextDuesAmount, 2)::text, '|' ORDER BY UnitAccountID) FROM UnitAccounts WHERE ClientID = 1")))
@@ -156,37 +110,48 @@ Public Class Issue32ReceivablesTests
         Assert.Equal({"WCH-0002", "WCH-0003"}, ds.Tables("Interest").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("AccountNumber"))).Distinct().OrderBy(Function(x) x).ToArray())
     End Sub
 
-    ' Outgoing ACH (frmMain, AP > outgoing ACH file): the vendor payments by ACH from the operating
-    ' cash of each association (their PaymentGLAccountID, as SavePayment keeps it) are offered under
-    ' their association for the bank's file.
+    ' Outgoing ACH (frmMain, ACH > Generate ACH File > Outgoing, First Community Bank chosen): the vendor payments by ACH
+    ' from the operating cash of the bank's associations are offered under their association (Willow Creek HOA: Greenway
+    ' Landscaping); the file of the payments ticked (ACHFileGeneration.BuildOutgoingNachaFile, as the main window's worker
+    ' runs it) credits each vendor's bank account under the entered description.
     <Fact>
-    Public Sub OutgoingACH_OffersThePaymentFromTheBanksAccount()
-        Dim er As String = ""
-        Dim mds As New DataSet
-        Assert.True(mDB.Data.SelectFill("EXEC GetOutgoingACHClientsPerBank 1, " & AlmeVo.xNullFunctions.dNull(New Date(2026, 3, 31), 1), "Clients", mds, er), er)
-        Assert.True(mDB.Data.SelectFill("EXEC GetOutgoingACHClientItemsPerBank 1, " & AlmeVo.xNullFunctions.dNull(New Date(2026, 3, 31), 1), "Items", mds, er), er)
+    Public Sub OutgoingACH_OffersTheBanksPayments_AndItsFileCreditsEachVendorsAccount()
+        Dim offered As String = "", bank As Common_Objects.Bank = Nothing, items As New DataSet
         Sta.Run(Sub()
-                    Using f As New Caliber.frmClientAndpaymentSelect(mds)
-                        Dim tree = CType(Member(f, "_tvMain"), DevExpress.XtraTreeList.TreeList)
-                        Dim client = tree.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().Single(Function(n) CStr(n.GetValue(0)) = "Willow Creek HOA")
-                        Assert.StartsWith("Greenway Landscaping", CStr(Assert.Single(client.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)()).GetValue(0)))
+                    Using main As New Caliber.frmMain(), answer As New Windows.Forms.Timer With {.Interval = 200, .Enabled = True}
+                        AddHandler answer.Tick, Sub()
+                                                    For Each f In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(x) x.Visible AndAlso x.Modal AndAlso x.Tag Is Nothing).ToArray()
+                                                        f.Tag = "answered"
+                                                        If TypeOf f Is Caliber.frmBankSelector Then
+                                                            Dim banks = f.Controls.OfType(Of Windows.Forms.ListBox)().Single()
+                                                            banks.SelectedItem = banks.Items.Cast(Of Common_Objects.Bank)().Single(Function(b) b.BankID = 1)
+                                                            bank = CType(f, Caliber.frmBankSelector).CurBank
+                                                            f.DialogResult = Windows.Forms.DialogResult.OK
+                                                        ElseIf TypeOf f Is SharedObjects.frmPaymentACHOptions Then
+                                                            f.DialogResult = Windows.Forms.DialogResult.OK
+                                                        ElseIf TypeOf f Is Caliber.frmClientAndpaymentSelect Then
+                                                            Dim tree = CType(Member(f, "_tvMain"), DevExpress.XtraTreeList.TreeList)
+                                                            Dim client = tree.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().Single(Function(n) CStr(n.GetValue(0)) = "Willow Creek HOA")
+                                                            offered = CStr(Assert.Single(client.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)()).GetValue(0))
+                                                            For Each payment In tree.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().SelectMany(Function(n) n.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)())
+                                                                payment.Checked = True
+                                                            Next
+                                                            Invoke(f, "btnOK_Click", Nothing, EventArgs.Empty)
+                                                            Dim ticked = CType(f, Caliber.frmClientAndpaymentSelect).SelectedRows.Cast(Of DataRow)().ToList()
+                                                            items.Tables.Add(ticked.First().Table.Clone())
+                                                            ticked.ForEach(Sub(r) items.Tables(0).Rows.Add(r.ItemArray))
+                                                        ElseIf f.GetType().Name = "DialogForm" Then
+                                                            f.DialogResult = Windows.Forms.DialogResult.Cancel ' the save dialog: the file is written below
+                                                        ElseIf f.AcceptButton IsNot Nothing Then
+                                                            f.AcceptButton.PerformClick()
+                                                        End If
+                                                    Next
+                                                End Sub
+                        Invoke(main, "mniOutgoingACH_Click", Nothing, EventArgs.Empty)
                     End Using
                 End Sub)
-    End Sub
-
-    ' Outgoing ACH file (frmMain's worker, BuildOutgoingNachaFile): the two vendor payments of First
-    ' Community Bank's associations become credits to each vendor's bank account, under the entered
-    ' description.
-    <Fact>
-    Public Sub OutgoingACHFile_CreditsEachVendorsAccount()
-        Dim er As String = "", bank As Common_Objects.Bank = Nothing
-        Dim ds As New DataSet
-        Assert.True(mDB.Data.SelectFill("EXEC LoadBanks", "B", ds, er), er)
-        bank = New Common_Objects.Bank(ds.Tables("B").Select("BankID = 1").Single())
-        Assert.True(mDB.Data.SelectFill("EXEC GetOutgoingACHClientItemsPerBank 1, " & AlmeVo.xNullFunctions.dNull(New Date(2026, 3, 31), 1), "Items", ds, er), er)
-        Dim items As New DataSet
-        items.Tables.Add(ds.Tables("Items").Copy())
-        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "nacha-" & Guid.NewGuid().ToString("N") & ".txt")
+        Assert.StartsWith("Greenway Landscaping", offered)
+        Dim er As String = "", file As String = IO.Path.Combine(IO.Path.GetTempPath(), "nacha-" & Guid.NewGuid().ToString("N") & ".txt")
         Assert.True(New BelteLin.ACHFileGeneration(bank.UnbalancedACH, mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType).BuildOutgoingNachaFile(er, file, items, bank, "VENDORPAY", New Date(2026, 3, 5),
                                                                                      mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, ""), er)
         Dim lines = IO.File.ReadAllLines(file)

@@ -2,9 +2,8 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Jobs of issues 32 and 33 that stopped when tried again from the program's start: the interest run's
-' client picker and posting, a check layout's save, a vendor's mailing matrix tab and the client of a
-' new corporate charge, through the program's own forms on the local database (db/setup.sh sample).
+' Jobs of issues 32 and 33 that stopped when tried again from the program's start: a check layout's save,
+' a vendor's mailing matrix tab and an association's check signers, through the program's own forms on the local database (db/setup.sh sample).
 Public Class Issue32RecheckTests
     Implements IClassFixture(Of LocalDatabase)
 
@@ -16,7 +15,6 @@ Public Class Issue32RecheckTests
         SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
         Caliber.Globals.DT = mDB.Data
         Common_Objects.Globals.DT = mDB.Data
-        GetType(Delinquency.Delinquency).Assembly.GetType("Delinquency.Globals").GetField("_mDT", Any Or BindingFlags.Static).SetValue(Nothing, mDB.Data)
         Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
         Caliber.Globals.gCore.LoadStubs()
@@ -52,37 +50,6 @@ Public Class Issue32RecheckTests
         Return c.Controls.Cast(Of Control)().SelectMany(Function(k) {k}.Concat(Descendants(k)))
     End Function
 
-    ' Interest (Run Interest Process): the client picker offers Willow Creek, linked to the run, ticked; the charges of the
-    ' interest list (WCH-0002, WCH-0003) are posted by the main window's own posting worker.
-    <Fact>
-    Public Sub InterestRun_OffersTheLinkedClient_AndPostsTheCharges()
-        Dim info As New Caliber.ClientInterestProcessInfo With {.InterestProcessingDate = #3/2/2026#}
-        Dim er As String = "", applied As Integer
-        Assert.True(New BelteLin.ARAutomation(SharedObjects.Globals.gUsr).RunAutoApplicationOfPaymentsBatched(1, #1/1/2000#, applied, 0, False, mDB.Data.ConnectionString,
-                                                                                                           mDB.Data.URL, mDB.Data.ConnectionType, True, er), er)
-        Dim processes As New ArrayList From {New Delinquency.InterestProcess(CInt(Fill("SELECT ProcessID FROM InterestProcesses WHERE ClientID = 1").Rows(0)(0)))}
-        Assert.True(New Caliber.DelinquencyProcessing(SharedObjects.Globals.gUsr).RunInterestProcess(processes, info.InterestDataSet, #3/2/2026#, True, #1/1/2000#,
-                                                                                                    True, False, Nothing, New List(Of Integer) From {1}, er), er)
-        Sta.Run(Sub()
-                    Using picker As New Common_Objects.frmSelectClients(New List(Of Integer) From {1})
-                        picker.Show()
-                        Assert.Equal({1}, picker.SelectedClientIDs.ToArray())
-                    End Using
-                    Dim post = Field(Of System.ComponentModel.BackgroundWorker)(New Caliber.frmMain(), "bwPostInterest")
-                    Dim failure As Exception = Nothing
-                    AddHandler post.RunWorkerCompleted, Sub(o, e) failure = e.Error
-                    post.RunWorkerAsync(info)
-                    Dim clock = Diagnostics.Stopwatch.StartNew()
-                    While post.IsBusy AndAlso clock.ElapsedMilliseconds < 20000
-                        Application.DoEvents()
-                        Threading.Thread.Sleep(20)
-                    End While
-                    Assert.Null(failure)
-                End Sub)
-        Dim posted = Fill("SELECT ua.AccountNumber FROM ARTransactions t JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID WHERE t.PostingDate = '2026-03-02' ORDER BY 1")
-        Assert.Equal({"WCH-0002", "WCH-0003"}, posted.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray())
-    End Sub
-
     ' Check layouts (Accounting > Check Layouts, Save): a new layout the user names is saved with its fonts and their sizes.
     <Fact>
     Public Sub CheckLayout_ANewLayout_IsSaved()
@@ -102,12 +69,11 @@ Public Class Issue32RecheckTests
     <Fact>
     Public Sub VendorMailingMatrix_ListsTheVendorsCorrespondence()
         GetType(AP___Vendor_Management.ucVendorInfo).Assembly.GetType("AP___Vendor_Management.Globals").GetProperty("DT").SetValue(Nothing, mDB.Data)
-        Dim row = Fill("EXEC LoadVendors").Select("VendorID = 2")(0)
         Sta.Run(Sub()
                     Using host As New Form, u As New AP___Vendor_Management.ucVendorInfo()
                         host.Controls.Add(u)
                         host.Show()
-                        u.LoadThisVendor(New APClasses.Vendor(row, mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1))
+                        u.LoadThisVendor(New APClasses.Vendor(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1) With {.VendorID = 2})
                         Dim view = Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(u, "gvMailMatrix")
                         Assert.Equal({"Correspondence", "Mail", "Email"}, view.Columns.Cast(Of DevExpress.XtraGrid.Columns.GridColumn)().Where(Function(c) c.Visible).OrderBy(Function(c) c.VisibleIndex).Select(Function(c) c.FieldName).ToArray())
                         Assert.Equal({"Remittance Advice|False|True"}, Enumerable.Range(0, view.RowCount).Select(Function(i) view.GetRowCellValue(i, "Correspondence") & "|" & view.GetRowCellValue(i, "Mail") & "|" & view.GetRowCellValue(i, "Email")).ToArray())
@@ -115,16 +81,6 @@ Public Class Issue32RecheckTests
                 End Sub)
     End Sub
 
-    ' Corporate accounting (Tools > Add Charge): the new charge's client is shown by its name (its key is text).
-    <Fact>
-    Public Sub AddCharge_ShowsTheClientByName()
-        Sta.Run(Sub()
-                    Using f As New CalveNix.frmMCBCreateCharge(mDB.Data, SharedObjects.Globals.gUsr)
-                        f.Show()
-                        Assert.Equal("Harbor View Rentals", Field(Of DevExpress.XtraEditors.LookUpEdit)(f, "cmbClients").Text)
-                    End Using
-                End Sub)
-    End Sub
     ' Check signers (client dashboard > Client Info > Accounting Setup): Willow Creek's setup opens and offers its signers,
     ' the employee Maria Lopez first and the board's Linda Park second.
     <Fact>

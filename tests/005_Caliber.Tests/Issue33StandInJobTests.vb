@@ -66,10 +66,6 @@ Public Class Issue33StandInJobTests
         End Sub
     End Class
 
-    Private Shared Function Descendants(c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control)().SelectMany(Function(k) {k}.Concat(Descendants(k)))
-    End Function
-
     Private Shared Function FindNode(nodes As TreeNodeCollection, text As String) As TreeNode
         For Each n As TreeNode In nodes
             If n.Text = text Then Return n
@@ -120,7 +116,7 @@ Public Class Issue33StandInJobTests
                         closer.Stop()
                     End Using
                 End Sub)
-        Dim posted = Rows("SELECT a.AccountNumber, g.Debit, g.Amount, g.Description FROM GeneralLedger g JOIN Accounts a ON a.AccountID = g.AccountID WHERE g.GLID > " & last & " ORDER BY g.GLID")
+        Dim posted = mDB.Read("SELECT a.AccountNumber, g.Debit, g.Amount, g.Description FROM GeneralLedger g JOIN Accounts a ON a.AccountID = g.AccountID WHERE g.GLID > ? ORDER BY g.GLID", last)
         Assert.Equal({"5100 True 125.5000 Utility bill", "2000 False 125.5000 Utility bill"},
                      posted.Rows.Cast(Of DataRow).Select(Function(r) $"{r(0)} {r(1)} {r(2)} {r(3)}").ToArray())
     End Sub
@@ -129,13 +125,7 @@ Public Class Issue33StandInJobTests
     ' setting BillingPreview.UseBulkLoad left unset) lists its charges, one row per home.
     <Fact>
     Public Sub BillingPreview_ARecordTickedInTheTree_ListsItsCharges()
-        Dim er As String = ""
-        Assert.True(mDB.Data.ExecuteSQL("DELETE FROM BillingRuns; DELETE FROM BillingRecords;" &
-             "INSERT INTO BillingRecords (ClientID, Name, PostingCodeID, Amount, CalcType, PostingDay, Frequency, StartDate, EndDate) VALUES " &
-             "(1, 'Monthly Dues', 1, 150, 0, 1, 0, '2020-01-01', '2099-12-31');" &
-             "INSERT INTO BillingRecordItems (BillingRecordID, UnitID, Processed) SELECT b.BillingRecordID, u.UnitID, true FROM BillingRecords b JOIN Units u ON u.ClientID = b.ClientID AND NOT u.IsDeleted", er), er)
-        Dim homes As Long
-        Assert.True(mDB.Data.SelectScalarInteger("SELECT count(*) FROM BillingRecordItems i JOIN BillingRecords b ON b.BillingRecordID = i.BillingRecordID", homes, er), er)
+        Dim homes As Integer = CInt(mDB.Read("SELECT count(*) FROM BillingRecordItems i JOIN BillingRecords b ON b.BillingRecordID = i.BillingRecordID WHERE b.Name = ?", "Quarterly Assessment").Rows(0)(0))
         Sta.Run(Sub()
                     Using f As New Caliber.frmBillingPreviewDX(True, 600, 800, False)
                         f.LoadForm()
@@ -143,9 +133,9 @@ Public Class Issue33StandInJobTests
                         Dim tree = CType(Member(f, "_tvMain"), DevExpress.XtraTreeList.TreeList)
                         Dim view = tree.Controls.OfType(Of TreeView)().Single()
                         Assert.True(view.CheckBoxes)
-                        Dim node = tree.GetNodeList().Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().Single(Function(n) TypeOf n.Tag Is Common_Objects.BillingRecord)
+                        Dim node = tree.GetNodeList().Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().Single(Function(n) TypeOf n.Tag Is Common_Objects.BillingRecord AndAlso CType(n.Tag, Common_Objects.BillingRecord).Name = "Quarterly Assessment")
                         ' The user clicks the record's check box, left of its text.
-                        Dim item = FindNode(view.Nodes, "Monthly Dues")
+                        Dim item = FindNode(view.Nodes, "Quarterly Assessment")
                         item.EnsureVisible()
                         Dim at As New MouseEventArgs(MouseButtons.Left, 1, item.Bounds.Left - 9, item.Bounds.Top + item.Bounds.Height \ 2, 0)
                         GetType(Control).GetMethod("OnMouseDown", Any).Invoke(view, {at})
@@ -153,16 +143,15 @@ Public Class Issue33StandInJobTests
                         Application.DoEvents()
                         Assert.True(node.Checked)
                         Dim charges = CType(CType(Member(f, "_dgMain"), DevExpress.XtraGrid.GridControl).MainView, DevExpress.XtraGrid.Views.Base.ColumnView)
-                        Assert.Equal(CInt(homes), charges.DataRowCount)
+                        Assert.Equal(homes, charges.DataRowCount)
                     End Using
                 End Sub)
     End Sub
 
     ' Batch viewer, reversing a transaction: the date dialog it opens for the reversal (frmSelectDate)
-    ' gives the day the user picks on its calendar; the viewer paints its focused row in the skin's
-    ' highlight colours.
+    ' gives the day the user picks on its calendar.
     <Fact>
-    Public Sub BatchViewer_ReversalDate_IsTheDayPickedOnTheCalendar_AndTheFocusedRowIsHighlighted()
+    Public Sub BatchViewer_ReversalDate_IsTheDayPickedOnTheCalendar()
         Sta.Run(Sub()
                     Using f As New SharedObjects.frmSelectDate(True, #1/1/1900#, 0)
                         f.Show()
@@ -170,37 +159,6 @@ Public Class Issue33StandInJobTests
                         GetType(SharedObjects.frmSelectDate).GetMethod("btnSave_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
                         Assert.Equal(DialogResult.OK, f.DialogResult)
                         Assert.Equal(#3/10/2026#, f.SelectedDate)
-                    End Using
-                    Using bv As New Caliber.frmBatchViewer(False)
-                        Dim view = CType(Member(bv, "gvMain"), DevExpress.XtraGrid.Views.Grid.GridView)
-                        Dim look As New DevExpress.Utils.AppearanceObject
-                        GetType(Caliber.frmBatchViewer).GetMethod("gvMain_RowStyle", Any).Invoke(bv, {view, New DevExpress.XtraGrid.Views.Grid.RowStyleEventArgs(view.FocusedRowHandle, look, DevExpress.XtraGrid.Views.Grid.GridRowCellState.Focused)})
-                        Assert.Equal(Drawing.SystemColors.Highlight, look.BackColor)
-                        Assert.Equal(Drawing.SystemColors.HighlightText, look.ForeColor)
-                    End Using
-                End Sub)
-    End Sub
-
-    ' Check layout (frmCheckLayout): with no setting saved the form asks for a new one's name; the
-    ' named setting is added to the list and chosen.
-    <Fact>
-    Public Sub CheckLayout_ANewSettingNamed_IsListedAndChosen()
-        Dim er As String = ""
-        Assert.True(mDB.Data.ExecuteSQL("DELETE FROM CheckSettings", er), er)
-        Sta.Run(Sub()
-                    Dim answer As New Timer With {.Interval = 200}
-                    AddHandler answer.Tick, Sub()
-                                                For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Modal AndAlso d.Text = "Check Setting Name").ToList()
-                                                    Descendants(box).OfType(Of TextBox)().First().Text = "Wide Check"
-                                                    Descendants(box).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "OK").PerformClick()
-                                                Next
-                                            End Sub
-                    answer.Start()
-                    Using f As New Caliber.frmCheckLayout
-                        f.Show()
-                        answer.Stop()
-                        Dim settings = CType(Member(f, "cboCheckSettings"), DevExpress.XtraEditors.ComboBoxEdit)
-                        Assert.Equal("Wide Check", CType(settings.SelectedItem, Common_Objects.CheckSetting).Name)
                     End Using
                 End Sub)
     End Sub

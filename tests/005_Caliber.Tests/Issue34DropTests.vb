@@ -45,11 +45,9 @@ Public Class Issue34DropTests
                         main.Close()
                     End Using
                 End Sub)
-        Dim er As String = "", ids As New List(Of Integer)
+        Dim ids As New List(Of Integer)
         For Each f In files
-            Dim id As Integer
-            Assert.True(mDB.Data.SelectScalarInteger("SELECT ItemID FROM Documents WHERE ItemType = 24 AND length(DocBlob) = " & New IO.FileInfo(f).Length & " AND DocTitle = '" & IO.Path.GetFileName(f) & "'", id, er), er)
-            ids.Add(id)
+            ids.Add(CInt(mDB.Read("SELECT ItemID FROM Documents WHERE ItemType = 24 AND length(DocBlob) = ? AND DocTitle = ?", CInt(New IO.FileInfo(f).Length), IO.Path.GetFileName(f)).Rows(0)(0)))
         Next
         Assert.Equal({1, 2}, ids.ToArray())
     End Sub

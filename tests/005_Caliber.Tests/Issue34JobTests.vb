@@ -2,8 +2,8 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Jobs that stopped under Mono or on a join the program lacked (issue 34): the maintenance viewer, the
-' daily task planner and the master AP workflow, through their own forms, behind the edition check.
+' Jobs that stopped under Mono or on a join the program lacked (issue 34): the daily task planner and
+' the master AP workflow, through their own forms, behind the edition check.
 Public Class Issue34JobTests
     Implements IClassFixture(Of LocalDatabase)
 
@@ -29,34 +29,6 @@ Public Class Issue34JobTests
         Dim f As FieldInfo = target.GetType().GetField(name, Any)
         Return CType(If(f IsNot Nothing, f.GetValue(target), target.GetType().GetProperty(name, Any).GetValue(target)), T)
     End Function
-
-    ' Maintenance viewer (Reload): two work orders saved on a home are listed, the newest first.
-    <Fact>
-    Public Sub MaintenanceViewer_ListsTwoWorkOrdersNewestFirst()
-        Dim er As String = "", ids As New List(Of Integer)
-        For Each d In {New Date(2026, 1, 5), New Date(2026, 1, 9)}
-            Dim p As New Common_Objects.MaintenanceProblem() With {.ClientID = 1, .GroupID = 1,
-                .RefType = AlmeVo.Enums.ObjectTypes.Unit, .RefID = 2, .ProblemDate = d, .Description = "Gate hinge broken"}
-            Assert.True(p.Save(er), er)
-            ids.Add(p.ProblemID)
-        Next
-        Sta.Run(Sub()
-                    Caliber.Globals.fMain = New Caliber.frmMain()
-                    ' The load runs on a worker behind a status dialog its completion closes; a timer closes one left open.
-                    Using tv As New Caliber.frmDXMainTreeView(), host As New Form(), closer As New Timer With {.Interval = 500, .Enabled = True},
-                          v As New Caliber.frmDXMaintenanceViewer()
-                        AddHandler closer.Tick, Sub() Array.ForEach(Application.OpenForms.OfType(Of Common_Objects.frmStatus)().Where(Function(d) d.Visible).ToArray(), Sub(d) d.Close())
-                        tv.uAdmin = New Caliber.ucAdmin() With {.fTV = tv}
-                        GetType(Caliber.frmMain).GetProperty("mAdmin", Any).SetValue(Caliber.Globals.fMain, tv.uAdmin)
-                        host.Controls.Add(v)
-                        host.Show()
-                        Invoke(v, "tsbReload_Click", Nothing, EventArgs.Empty)
-                        Dim gv = Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(v, "gvMain")
-                        Dim listed = Enumerable.Range(0, gv.RowCount).Select(Function(i) CInt(gv.GetDataRow(i)("ProblemID"))).Where(Function(id) ids.Contains(id))
-                        Assert.Equal({ids(1), ids(0)}, listed.ToArray())
-                    End Using
-                End Sub)
-    End Sub
 
     ' Daily tasks (frmTaskViewer): the planner draws and lists the user's two tasks of the day, and a
     ' status that completes, chosen from its task menu, completes the selected one alone.

@@ -36,6 +36,35 @@ Public Class LedgerJobTests
                 End Sub)
     End Sub
 
+    ' Budgeting (Select Budget, then frmBudgeting's Save through Budget.Save): Willow Creek's 2027 budget, chosen as the
+    ' select dialog offers it, with two amounts changed is saved, and reading it again gives the same lines with the new amounts.
+    <Fact>
+    Public Sub ChangedBudgetAmounts_AreSaved_AndReadBack()
+        Dim chosen As Common_Objects.Budget = Nothing
+        Sta.Run(Sub()
+                    Using f As New Budgeting.frmSelectBudget(SharedObjects.Globals.gUsr)
+                        f.Show()
+                        chosen = f.curBudget
+                    End Using
+                End Sub)
+        Assert.Equal({1, 2027}, {chosen.ClientID, chosen.Year})
+        Dim er As String = ""
+        Assert.True(chosen.LoadBudgetLines(er), er)
+        Dim lines = chosen.BudgetLines.Cast(Of Common_Objects.BudgetLine).ToList()
+        lines(0).BudgetItems(0).Amount = 160D
+        lines(1).BudgetItems(1).Amount = 500D
+        For Each l In lines
+            l.BudgetLineID = 0
+        Next
+        Assert.True(chosen.Save(er), er)
+
+        Dim again As New Common_Objects.Budget With {.BudgetID = chosen.BudgetID}
+        Assert.True(again.LoadBudgetLines(er), er)
+        Dim read = again.BudgetLines.Cast(Of Common_Objects.BudgetLine).ToList()
+        Assert.Equal(lines.Count, read.Count)
+        Assert.Equal({160D, 500D}, {read(0).BudgetItems(0).Amount, read(1).BudgetItems(1).Amount})
+    End Sub
+
     ' A designer's control (a WithEvents field stands as a property of that name).
     Private Shared Function Control(owner As Object, name As String) As Object
         Return owner.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(owner)

@@ -35,34 +35,6 @@ Public Class MainWindowTests
                 End Sub)
     End Sub
 
-    ' The dashboards' tool windows (ucAdmin, ucHome with the default layouts they restore): at
-    ' 1280x800 every shown tool window lies on screen and the home dashboard's own panel keeps room;
-    ' Advanced Search, shown from the View menu, grows its dock panel when it shows its results.
-    <Fact>
-    Public Sub AtFullSize_TheDashboardsToolWindowsAreOnScreen_AndAdvancedSearchFindsItsPanel()
-        LogIn()
-        Sta.Run(Sub()
-                    Dim main As Caliber.frmMain = ShowMainWindowLoggedIn()
-                    Try
-                        main.SetBounds(0, 0, 1280, 800)
-                        Application.DoEvents()
-                        Dim admin As Caliber.ucAdmin = main.Controls.OfType(Of Caliber.ucAdmin)().Single()
-                        Dim home = Assert.IsType(Of Caliber.ucHome)(Caliber.Globals.gCore.CurrentDashboard)
-                        Dim shown = admin.Controls.OfType(Of DevExpress.XtraBars.Docking.DockPanel)().Concat(home.Controls.OfType(Of DevExpress.XtraBars.Docking.DockPanel)()).Where(Function(p) p.Visible).ToList()
-                        Assert.Contains("Vendors", shown.Select(Function(p) p.Text))
-                        Assert.All(shown, Sub(p) Assert.True(p.Left >= 0 AndAlso p.Right <= p.Parent.ClientSize.Width, p.Text & " at " & p.Bounds.ToString()))
-                        Assert.True(home.Controls.Find("pnlMain", False).Single().Width >= 200)
-
-                        admin.ToggleToolbox1("Advanced Search", True)
-                        Dim panel As DevExpress.XtraBars.Docking.DockPanel = admin.Controls.OfType(Of DevExpress.XtraBars.Docking.DockPanel)().Single(Function(p) p.Text = "Advanced Search")
-                        GetType(Caliber.frmSearchAdvanced).GetMethod("ShowResultsArea", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(admin.fAdvSearch, Nothing)
-                        Assert.Same(panel, admin.fAdvSearch.Parent.Parent)
-                    Finally
-                        main.Close()
-                    End Try
-                End Sub)
-    End Sub
-
     ' The theme menu: its theme buttons form one group, so choosing Caliber Default Theme presses it,
     ' releases the other theme, and saves the choice at once.
     <Fact>

@@ -25,4 +25,17 @@ Public Class LocalDatabase
         Dim er As String = ""
         Assert.True(Data.ExecuteSQL("DROP TABLE IF EXISTS test_units; CREATE TABLE test_units (id int, name varchar(40))", er), er)
     End Sub
+
+    ' A result read back with SQL whose values are parameters: the i-th ? takes the i-th value.
+    Public Function Read(sql As String, ParamArray values As Object()) As DataTable
+        Using cn As New OleDb.OleDbConnection(Data.ConnectionString), cmd As New OleDb.OleDbCommand(sql, cn)
+            For Each v As Object In values
+                cmd.Parameters.AddWithValue("?", v)
+            Next
+            cn.Open()
+            Dim t As New DataTable
+            t.Load(cmd.ExecuteReader())
+            Return t
+        End Using
+    End Function
 End Class
