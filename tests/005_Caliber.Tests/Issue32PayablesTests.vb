@@ -83,19 +83,43 @@ Public Class Issue32PayablesTests
     ' is offered, a file of its unsent check is built and listed with its count, and clearing it frees the check again.
     <Fact>
     Public Sub PositivePayFile_IsBuiltForTheBank_ListedAndCleared()
-        Dim banks = Fill("EXEC [LoadBanksForPP]")
-        Assert.Equal({"First Community Bank|4"}, banks.Rows.Cast(Of DataRow)().Select(Function(r) r("Name") & "|" & r("PPOutputType")).ToArray())
+        Dim offered As String() = Nothing
+        Dim listed = Function() As String()
+                         Dim rows As String() = Nothing
+                         Sta.Run(Sub()
+                                     Using f As New Caliber.frmPosPayBatches(SharedObjects.Globals.gUsr)
+                                         f.Show()
+                                         rows = CType(f.Controls.Find("dgPosPayFiles", True)(0), DataGridView).Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) String.Concat(r.Cells(0).Value, "|", r.Cells(3).Value)).ToArray()
+                                     End Using
+                                 End Sub)
+                         Return rows
+                     End Function
+        Sta.Run(Sub()
+                    Using main As New Caliber.frmMain()
+                        GetType(Caliber.frmMain).GetMethod("CreatePositivePayFileToolStripMenuItem_DropDownOpening", Any).Invoke(main, {Nothing, EventArgs.Empty})
+                        Dim menu = CType(GetType(Caliber.frmMain).GetProperty("CreatePositivePayFileToolStripMenuItem", Any).GetValue(main), Caliber.DJBarSubItem)
+                        Dim items As New List(Of String)
+                        For Each link As DevExpress.XtraBars.BarItemLink In menu.ItemLinks
+                            Dim bank = TryCast(link.Item.Tag, DataRow)
+                            If bank IsNot Nothing Then items.Add(link.Item.Caption & "|" & CStr(bank("PPOutputType")))
+                        Next
+                        offered = items.ToArray()
+                    End Using
+                End Sub)
+        Assert.Equal({"First Community Bank|4"}, offered)
         Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "h4-pospay-" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(folder)
         Dim pp As New BelteLin.PositivePayFileGeneration(1, New Date(2025, 1, 1), 4, folder)
         Dim er As String = ""
         Assert.True(pp.BuildFile(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, er), er)
         Assert.Contains("2001", IO.File.ReadAllText(pp.GetWrittenFileName))
-        Dim listed = Fill("EXEC LoadPositivePayBatches")
-        Assert.Equal({"First Community Bank|1"}, listed.Rows.Cast(Of DataRow)().Select(Function(r) r("BankName") & "|" & r("TransactionCount")).ToArray())
+        Assert.Equal({"First Community Bank|1"}, listed())
         Assert.True(pp.RollBackPPFile(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, er), er)
-        Assert.Empty(Fill("EXEC LoadPositivePayBatches").Rows)
-        Assert.Equal(1, Fill("EXEC LoadPaymentsForPositivePayOutput 1, '1/1/2025'").Rows.Count)
+        Assert.Empty(listed())
+        ' The check is free again: a new file takes it.
+        Dim again As New BelteLin.PositivePayFileGeneration(1, New Date(2025, 1, 1), 4, folder)
+        Assert.True(again.BuildFile(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, er), er)
+        Assert.Contains("2001", IO.File.ReadAllText(again.GetWrittenFileName))
     End Sub
     ' Central disbursing (AP > Central Disbursing): the window lists the management company's own accounts and, as
     ' pending transfers and payments, the associations' payments made through it (GL-1003, BSE-2003) alone.
