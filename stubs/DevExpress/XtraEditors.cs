@@ -1010,17 +1010,18 @@ namespace DevExpress.XtraEditors
         protected virtual void OnItemCheck(ItemCheckEventArgs e) => ItemCheck?.Invoke(this, e);
         protected virtual void OnSelectedIndexChanged(EventArgs e) => SelectedIndexChanged?.Invoke(this, e);
         public override bool GetItemChecked(int index) => Items[index].CheckState == CheckState.Checked;
-        public void SetItemChecked(int index, bool value) => Items[index].CheckState = value ? CheckState.Checked : CheckState.Unchecked;
-        public void SetItemCheckState(int index, CheckState value) => Items[index].CheckState = value;
-        public void CheckAll() { foreach (CheckedListBoxItem i in Items) i.CheckState = CheckState.Checked; }
-        public void UnCheckAll() { foreach (CheckedListBoxItem i in Items) i.CheckState = CheckState.Unchecked; }
+        public void SetItemChecked(int index, bool value) => SetItemCheckState(index, value ? CheckState.Checked : CheckState.Unchecked);
+        /// <summary>A change made in code raises ItemCheck, as a user's check does.</summary>
+        public void SetItemCheckState(int index, CheckState value) { if (Items[index].CheckState == value) return; Items[index].CheckState = value; OnItemCheck(new ItemCheckEventArgs(index, value)); }
+        public void CheckAll() { for (int i = 0; i < Items.Count; i++) SetItemCheckState(i, CheckState.Checked); }
+        public void UnCheckAll() { for (int i = 0; i < Items.Count; i++) SetItemCheckState(i, CheckState.Unchecked); }
         public object GetItemValue(int index) => Items[index].Value;
         public string GetItemText(int index) => Items[index].ToString();
         /// <summary>The item (a CheckedListBoxItem) at the index.</summary>
         public object GetItem(int index) => Items[index];
         public void ClearSelected() => box.ClearSelected();
-        /// <summary>The values of the checked items, in list order.</summary>
-        public System.Collections.Generic.List<object> CheckedItems => CheckedItemsValues();
+        /// <summary>The checked items, in list order: the CheckedListBoxItem objects, or with a DataSource the values.</summary>
+        public System.Collections.Generic.List<object> CheckedItems { get { var l = new System.Collections.Generic.List<object>(); foreach (CheckedListBoxItem i in Items) if (i.CheckState == CheckState.Checked) l.Add(dataSource != null ? i.Value : i); return l; } }
         public int CheckedItemsCount => CheckedItemsValues().Count;
         public System.Collections.Generic.List<object> CheckedItemsValues()
         {
