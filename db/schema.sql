@@ -2981,7 +2981,7 @@ CREATE TABLE IF NOT EXISTS TemplateAssignments (TemplateID integer NOT NULL, Ite
 CREATE TABLE IF NOT EXISTS ClientCFLinks (ClientID integer NOT NULL, CFTypeID integer NOT NULL);
 
 -- The payment providers a client's web site offers (SavePaymentProviderLink, ClearPaymentProviderLink).
-CREATE TABLE IF NOT EXISTS LinkClientToPaymentProvider (ClientID integer NOT NULL, PPID integer NOT NULL);
+CREATE TABLE IF NOT EXISTS LinkClientToPaymentProvider (ClientID integer NOT NULL, ProviderID integer NOT NULL);
 
 -- The archive options (ArchiveOptions: SaveArchiveOptions, GetArchiveSettings): one row.
 CREATE TABLE IF NOT EXISTS ArchiveOptions (

@@ -2410,14 +2410,14 @@ $$;
 -- CaliberWebSettings: "SavePaymentProviderLink" (@ClientID, @PPID, @UserID) links a payment provider to the client.
 CREATE OR REPLACE FUNCTION SavePaymentProviderLink(p_ClientID integer, p_PPID integer, p_UserID integer) RETURNS void
 LANGUAGE sql AS $$
-  INSERT INTO LinkClientToPaymentProvider (ClientID, PPID) SELECT $1, $2
-  WHERE NOT EXISTS (SELECT 1 FROM LinkClientToPaymentProvider l WHERE l.ClientID = $1 AND l.PPID = $2)
+  INSERT INTO LinkClientToPaymentProvider (ClientID, ProviderID) SELECT $1, $2
+  WHERE NOT EXISTS (SELECT 1 FROM LinkClientToPaymentProvider l WHERE l.ClientID = $1 AND l.ProviderID = $2)
 $$;
 
 -- CaliberWebSettings: "ClearPaymentProviderLink" (@ClientID, @PPID, @UserID) unlinks it.
 CREATE OR REPLACE FUNCTION ClearPaymentProviderLink(p_ClientID integer, p_PPID integer, p_UserID integer) RETURNS void
 LANGUAGE sql AS $$
-  DELETE FROM LinkClientToPaymentProvider WHERE ClientID = $1 AND PPID = $2
+  DELETE FROM LinkClientToPaymentProvider WHERE ClientID = $1 AND ProviderID = $2
 $$;
 
 -- UnitAccount.Save (a new account), frmNextDuesOptions: "EXEC UpdateNextDuesAmounts <UnitAccountID or 0: all the client's accounts>, <ClientID>,
