@@ -23,3 +23,7 @@ if [ -z "${SENDGRID_HOST:-}" ]; then
   run sendgrid.log mono "$here/stubs/SendGrid/bin/Debug/SendGridStandIn.exe" http://localhost:5090/ "$appdata/sendgrid-mail.jsonl"
   echo "export SENDGRID_HOST=http://localhost:5090"
 fi
+
+# The task agent (stubs/TaskAgent): the Advanced Automation jobs and AR > Import Lockbox File's list, at the address the
+# task agent partner's BaseUrl names (the sample book: http://localhost:5093/taskagent); the jobs are kept in taskagent-jobs.json.
+run taskagent.log mono "$here/stubs/TaskAgent/bin/Debug/TaskAgentStandIn.exe" http://localhost:5093/taskagent/ "$appdata/taskagent-jobs.json"

@@ -736,9 +736,9 @@ INSERT INTO Insurance (Name, RefType, RefID, InsuranceCompany, PolicyNumber, Beg
 VALUES ('General liability', 14, 1, 'Cascade Mutual', 'GL-55012', '2025-07-01', '2027-06-30', 1000000, 1000, 1),
        ('Master policy', 1, 1, 'Northwest Casualty', 'MP-2210', '2025-03-01', '2026-02-28', 5000000, 5000, 1);
 -- Task agent login (frmTaskAgentLogin, Tools > Task Agent Configuration): the task agent partner the program names by its
--- id (TASK_AGENT_PARTNER_ID 3), on this machine, its credentials not yet entered.
+-- id (TASK_AGENT_PARTNER_ID 3), on this machine (the task agent stand-in of 005_Caliber/services.sh), its credentials not yet entered.
 INSERT INTO IntegrationPartners (IntegrationPartnerID, CompanyName, BaseUrl, Visibility, AllowEditCredentials)
-VALUES (3, 'Task Agent', 'http://localhost/taskagent', 'Internal', true) ON CONFLICT (IntegrationPartnerID) DO NOTHING;
+VALUES (3, 'Task Agent', 'http://localhost:5093/taskagent', 'Internal', true) ON CONFLICT (IntegrationPartnerID) DO NOTHING;
 DO $$ BEGIN PERFORM setval(pg_get_serial_sequence('IntegrationPartners', 'integrationpartnerid'), (SELECT max(IntegrationPartnerID) FROM IntegrationPartners)); END $$;
 -- Remit Funds to Rental Owners (frmRemitFundsForRentalOwners, by division): Harbor View Rentals stands at the top of the
 -- tree (ParentID 0), so it is in no division, as the remit form's clients with no division are told (DivisionID 0).

@@ -137,7 +137,7 @@ Public Class Issue34JobTests
                     End Using
                 End Sub)
         Dim p = Common_Objects.CommonFunctions.GetIntegrationPartner(3, mDB.Data, Nothing)
-        Assert.Equal("Task Agent|http://localhost/taskagent|agent.maria|Rooftop-7", p.CompanyName & "|" & p.BaseUrl & "|" & p.ClientId & "|" & p.ClientSecret)
+        Assert.Equal("Task Agent|http://localhost:5093/taskagent|agent.maria|Rooftop-7", p.CompanyName & "|" & p.BaseUrl & "|" & p.ClientId & "|" & p.ClientSecret)
     End Sub
 
     ' E-mail drop onto a note's documents (ucDXDocuments): the dropped file is saved with the note as a document
