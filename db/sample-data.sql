@@ -1015,6 +1015,11 @@ INSERT INTO Alerts (AlertType, AlertText, AlertDate, CreatedBy, ClientID)
 VALUES (5, 'ACH file generated for Willow Creek HOA', LOCALTIMESTAMP - interval '5 days', 1, 1), (0, 'The office closes at noon on Friday', LOCALTIMESTAMP - interval '2 days', 1, 0);
 INSERT INTO AlertLinks (AlertID, UserID, UserType, Handled, IsDisplayed, HandledDate)
 SELECT a.AlertID, 1, 0, true, true, a.AlertDate FROM Alerts a WHERE a.AlertText IN ('ACH file generated for Willow Creek HOA', 'The office closes at noon on Friday');
+-- Alerts > Create Global Alert: the alert kind of global messages (event type 0, static, as the alert engine reads it through
+-- GetAlertIDByType), which both employees take (Manage Alert Subscriptions), so a global alert reaches their Alerts toolboxes.
+INSERT INTO AlertTypes (AlertTypeID, AlertTypeText, IsStatic, Enabled, CreatedBy) VALUES (0, 'Global Message', true, true, 1);
+INSERT INTO AlertSubscriptions (AlertTypeID, UserID, Enabled, ModifiedBy)
+SELECT t.ID, e.EmployeeID, true, 1 FROM AlertTypes t, Employees e WHERE t.AlertTypeID = 0 AND t.IsStatic AND e.Email IN ('maria.lopez@example.com', 'daniel.kim@example.com');
 INSERT INTO ArcSteps (ClientID, StageID, StepType, StepText, DisplayOrder, ResponsibleParty, AppliesToAll)
 SELECT 0, s.ID, 0, x.t, x.o, 0, true FROM ArchitecturalStages s, (VALUES ('Application received', 1), ('Site visit', 2)) x(t, o) WHERE s.StageCode = 'REV';
 INSERT INTO ArcProcessTypeLinks (ProcessID, TypeID) SELECT p.ProcessID, t.ID FROM NotificationProcesses p, ArchitecturalTypes t
