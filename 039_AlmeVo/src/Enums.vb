@@ -4721,14 +4721,14 @@ Public Class Enums
         ' The report group form (089) loads the templates of every usage.
         All = -1
     ' Names the 005 (Caliber) files use.
-    ArchitecturalLetter = 9
-    DelinquencyLetter = 10
+    ArchitecturalLetter = Architectural
+    DelinquencyLetter = Delinquency
     Email = 11
-    EscrowDocument = 12
-    MaintenanceCompanyInvoice = 13
-    MiscellaneousLetter = 14
+    EscrowDocument = EscrowDocuments
+    MaintenanceCompanyInvoice = MaintenanceCompany
+    MiscellaneousLetter = Miscellaneous
     StandardLetters = 15
-    ViolationLetter = 16
+    ViolationLetter = Violation
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         EmailAndLetter = 17
         ' The letters after a deposit (005 frmNFSWizard).
