@@ -2737,7 +2737,7 @@ Public Class Enums
     NA = 7
     Saved = 8
     UnInitialized = 9
-    Unstable_Unchanged = 10
+    Unstable_Unchanged = AlreadyExists
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         New_Object = [New]
         Untouched = NoChange

@@ -51,7 +51,7 @@ Public Class Issue47AdminTests
                 End Sub)
     End Sub
 
-    ' Templates (edit): a violation letter template chosen in the tree shows its usage ticked, so a save keeps it.
+    ' Templates (edit): a violation letter template chosen in the tree shows its usage ticked, and an edit of it can be saved.
     <Fact>
     Public Sub TemplatesForm_ShowsAViolationTemplatesUsage()
         Sta.Run(Sub()
@@ -63,6 +63,8 @@ Public Class Issue47AdminTests
                         tree.SelectedNode = group.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().First(Function(n) CStr(n.GetValue(0)) = "Fence Violation Notice")
                         Dim usage = Field(Of ControlsLib.TGCheckedListBox)(f, "clstUsage")
                         Assert.Equal({"Violation Letter"}, usage.CheckedItems().Cast(Of Common_Objects.ListItem)().Select(Function(i) i.Text).ToArray())
+                        Field(Of Control)(f, "txtName").Text = "Fence and hedge notice"
+                        Assert.True(Field(Of Control)(f, "btnSave").Enabled)
                     End Using
                 End Sub)
     End Sub
