@@ -736,9 +736,9 @@ INSERT INTO Insurance (Name, RefType, RefID, InsuranceCompany, PolicyNumber, Beg
 VALUES ('General liability', 14, 1, 'Cascade Mutual', 'GL-55012', '2025-07-01', '2027-06-30', 1000000, 1000, 1),
        ('Master policy', 1, 1, 'Northwest Casualty', 'MP-2210', '2025-03-01', '2026-02-28', 5000000, 5000, 1);
 -- Task agent login (frmTaskAgentLogin, Tools > Task Agent Configuration): the task agent partner the program names by its
--- id (TASK_AGENT_PARTNER_ID 3), on this machine, its credentials not yet entered.
+-- id (TASK_AGENT_PARTNER_ID 3), on this machine (the task agent stand-in of 005_Caliber/services.sh), its credentials not yet entered.
 INSERT INTO IntegrationPartners (IntegrationPartnerID, CompanyName, BaseUrl, Visibility, AllowEditCredentials)
-VALUES (3, 'Task Agent', 'http://localhost/taskagent', 'Internal', true) ON CONFLICT (IntegrationPartnerID) DO NOTHING;
+VALUES (3, 'Task Agent', 'http://localhost:5093/taskagent', 'Internal', true) ON CONFLICT (IntegrationPartnerID) DO NOTHING;
 DO $$ BEGIN PERFORM setval(pg_get_serial_sequence('IntegrationPartners', 'integrationpartnerid'), (SELECT max(IntegrationPartnerID) FROM IntegrationPartners)); END $$;
 -- Remit Funds to Rental Owners (frmRemitFundsForRentalOwners, by division): Harbor View Rentals stands at the top of the
 -- tree (ParentID 0), so it is in no division, as the remit form's clients with no division are told (DivisionID 0).
@@ -1015,6 +1015,11 @@ INSERT INTO Alerts (AlertType, AlertText, AlertDate, CreatedBy, ClientID)
 VALUES (5, 'ACH file generated for Willow Creek HOA', LOCALTIMESTAMP - interval '5 days', 1, 1), (0, 'The office closes at noon on Friday', LOCALTIMESTAMP - interval '2 days', 1, 0);
 INSERT INTO AlertLinks (AlertID, UserID, UserType, Handled, IsDisplayed, HandledDate)
 SELECT a.AlertID, 1, 0, true, true, a.AlertDate FROM Alerts a WHERE a.AlertText IN ('ACH file generated for Willow Creek HOA', 'The office closes at noon on Friday');
+-- Alerts > Create Global Alert: the alert kind of global messages (event type 0, static, as the alert engine reads it through
+-- GetAlertIDByType), which both employees take (Manage Alert Subscriptions), so a global alert reaches their Alerts toolboxes.
+INSERT INTO AlertTypes (AlertTypeID, AlertTypeText, IsStatic, Enabled, CreatedBy) VALUES (0, 'Global Message', true, true, 1);
+INSERT INTO AlertSubscriptions (AlertTypeID, UserID, Enabled, ModifiedBy)
+SELECT t.ID, e.EmployeeID, true, 1 FROM AlertTypes t, Employees e WHERE t.AlertTypeID = 0 AND t.IsStatic AND e.Email IN ('maria.lopez@example.com', 'daniel.kim@example.com');
 INSERT INTO ArcSteps (ClientID, StageID, StepType, StepText, DisplayOrder, ResponsibleParty, AppliesToAll)
 SELECT 0, s.ID, 0, x.t, x.o, 0, true FROM ArchitecturalStages s, (VALUES ('Application received', 1), ('Site visit', 2)) x(t, o) WHERE s.StageCode = 'REV';
 INSERT INTO ArcProcessTypeLinks (ProcessID, TypeID) SELECT p.ProcessID, t.ID FROM NotificationProcesses p, ArchitecturalTypes t
