@@ -1,8 +1,11 @@
-// Stand-in for the PayLease payment gateway client: a plain gateway that keeps the properties, residents
-// and transactions it is given in memory (no host is called). Only the members the project's files call.
-// It accepts only the credentials the setting CALIBER_PAYLEASE_CREDENTIALS names ("username:password").
+// Stand-in for the PayLease payment gateway client: a plain gateway that keeps the properties and residents
+// it is given in memory (no host is called); it is given no payments, so a resident's transaction history is
+// empty. Only the members the project's files call. It accepts the caller's credentials (the calling
+// program's appSettings PayLeaseUsername and PayLeasePassword) only where they are the ones the setting
+// CALIBER_PAYLEASE_CREDENTIALS names ("username:password").
 using System;
 using System.Collections.Generic;
+using System.Configuration;
 using System.Data;
 using System.Linq;
 using PayLeaseAPI.Classes;
@@ -15,14 +18,14 @@ namespace PayLease
         private const string Valid = "VALID";
         private readonly Dictionary<string, Property> _properties = new Dictionary<string, Property>(StringComparer.OrdinalIgnoreCase);
         private readonly Dictionary<string, Resident> _residents = new Dictionary<string, Resident>(StringComparer.OrdinalIgnoreCase);
-        private readonly List<Transaction> _transactions = new List<Transaction>();
 
         public bool CheckCredentials(ref string code, ref string eMsg)
         {
             string[] named = (Environment.GetEnvironmentVariable("CALIBER_PAYLEASE_CREDENTIALS") ?? "").Split(new[] { ':' }, 2);
-            bool ok = named.Length == 2 && named[0] != "" && named[1] != "";
+            string user = ConfigurationManager.AppSettings["PayLeaseUsername"], password = ConfigurationManager.AppSettings["PayLeasePassword"];
+            bool ok = named.Length == 2 && named[0] != "" && named[1] != "" && user == named[0] && password == named[1];
             code = ok ? Valid : "INVALID";
-            eMsg = ok ? "" : "No PayLease credentials are set (CALIBER_PAYLEASE_CREDENTIALS).";
+            eMsg = ok ? "" : "The PayLease credentials (PayLeaseUsername, PayLeasePassword) are not the ones CALIBER_PAYLEASE_CREDENTIALS names.";
             return ok;
         }
 
@@ -79,7 +82,7 @@ namespace PayLease
 
         public bool GetResidentTransactionHistory(string secondaryResidentId, ref List<Transaction> transactions, ref string eMsg)
         {
-            transactions = _transactions.Where(t => string.Equals(t.SecondaryResidentID, secondaryResidentId, StringComparison.OrdinalIgnoreCase)).ToList();
+            transactions = new List<Transaction>();
             return true;
         }
     }

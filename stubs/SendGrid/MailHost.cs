@@ -3,8 +3,9 @@
 //   POST /v3/mail/send   (057 SendGridFuncs, through the SendGrid client) keeps the mail and answers 202;
 //   POST /EventReport?customerID=N&startDate=yyyy-M-d, body ["bounce",...]   (042 Reports, the bounce
 //        report) answers the delivery events of the kept mails of that customer since that day.
-// Each recipient's mail is delivered when the host of its address is found (DNS), bounces when it
-// isn't, and is dropped when the address bounced before, as the service does.
+// Each recipient's mail is delivered, or bounces when the domain of its address is under the reserved
+// name ".invalid" (decided from the address alone, no lookup), and is dropped when the address bounced
+// before, as the service does.
 //   mono SendGridStandIn.exe http://localhost:5090/ [FILE]   (FILE keeps the mails between runs)
 using System;
 using System.Collections.Generic;
@@ -83,7 +84,7 @@ namespace SendGridStandIn
                     ["CustomerID"] = customerId, ["subject"] = (string)mail["subject"] };
                 if (events.Any(x => (string)x["email"] == email && (string)x["event"] == "bounce"))
                     { e["event"] = "dropped"; e["reason"] = "Bounced Address"; }
-                else if (HostFound(domain))
+                else if (!(domain == "invalid" || domain.EndsWith(".invalid")))
                     { e["event"] = "delivered"; e["response"] = "250 OK"; }
                 else
                     { e["event"] = "bounce"; e["type"] = "bounce"; e["status"] = "5.1.2"; e["reason"] = "550 5.1.2 Host or domain name not found: " + domain; }
@@ -92,11 +93,6 @@ namespace SendGridStandIn
             }
             response.Headers["X-Message-Id"] = messageId;
             return (202, "");
-        }
-
-        private static bool HostFound(string domain)
-        {
-            try { return Dns.GetHostAddresses(domain).Length > 0; } catch { return false; }
         }
 
         // The events of the customer's mails since the start of the given day, of the types asked for.
