@@ -23,3 +23,28 @@ if [ -z "${SENDGRID_HOST:-}" ]; then
   run sendgrid.log mono "$here/stubs/SendGrid/bin/Debug/SendGridStandIn.exe" http://localhost:5090/ "$appdata/sendgrid-mail.jsonl"
   echo "export SENDGRID_HOST=http://localhost:5090"
 fi
+
+# The print queue, a device this machine lacks (Debian's cups and printer-driver-cups-pdf): cupsd on localhost at
+# CALIBER_CUPS_PORT (6310), from a config folder of its own, with one queue, Caliber-PDF, the default printer, that
+# writes each print job as a PDF file into $appdata/printed. cups-pdf reads its settings from /etc/cups only, so
+# cupsd runs in a mount namespace of its own that sees the folder's cups-pdf.conf there (root, as cups-pdf needs).
+if [ -z "${CUPS_SERVER:-}" ] && command -v cupsd >/dev/null; then
+  port="${CALIBER_CUPS_PORT:-6310}"; cups="${TMPDIR:-/tmp}/caliber-cups-$(echo "$appdata" | md5sum | cut -c1-8)"
+  rm -rf "$cups"; mkdir -p "$cups" "$appdata/printed"; cp -r /etc/cups/. "$cups/"; mkdir -p "$cups/spool/tmp" "$cups/cache" "$cups/state" "$cups/log"
+  chmod 755 "$cups"; chown -R lp:lp "$cups/spool" "$cups/cache" "$cups/state"
+  sed -i -e '/^Listen /d' -e '/^Port /d' -e 's/^Browsing .*/Browsing No/' -e "1i Listen localhost:$port\nListen $cups/cups.sock" "$cups/cupsd.conf"
+  printf '%s\n' "ServerRoot $cups" "RequestRoot $cups/spool" "TempDir $cups/spool/tmp" "CacheDir $cups/cache" "StateDir $cups/state" \
+    "ErrorLog $cups/log/error_log" "AccessLog $cups/log/access_log" "PageLog $cups/log/page_log" "User lp" "Group lp" "SystemGroup root" >"$cups/cups-files.conf"
+  sed -i "s|^Out .*|Out $appdata/printed|" "$cups/cups-pdf.conf"
+  run cups.log unshare -m sh -c 'mount --bind "$1/cups-pdf.conf" /etc/cups/cups-pdf.conf && exec cupsd -f -c "$1/cupsd.conf" -s "$1/cups-files.conf"' sh "$cups"
+  for _ in $(seq 50); do lpstat -h "$cups/cups.sock" -r 2>/dev/null | grep -q "is running" && break; sleep 0.2; done
+  lpadmin -h "$cups/cups.sock" -p Caliber-PDF -E -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd >>"$appdata/cups.log" 2>&1
+  lpadmin -h "$cups/cups.sock" -d Caliber-PDF >>"$appdata/cups.log" 2>&1
+  echo "export CUPS_SERVER=localhost:$port"
+fi
+
+# A mail server (Debian's python3-aiosmtpd) for the program's own SMTP mail (E-mail Settings: server localhost, port
+# CALIBER_SMTP_PORT, 2525, no SSL): it takes every mail and keeps each as it came, one file a mail in $appdata/mail/new.
+if /usr/bin/python3 -c 'import aiosmtpd' 2>/dev/null; then
+  run smtp.log /usr/bin/python3 -m aiosmtpd -n -l "localhost:${CALIBER_SMTP_PORT:-2525}" -c aiosmtpd.handlers.Mailbox "$appdata/mail"
+fi
