@@ -38,7 +38,7 @@ if [ -z "${CUPS_SERVER:-}" ] && command -v cupsd >/dev/null; then
   sed -i "s|^Out .*|Out $appdata/printed|" "$cups/cups-pdf.conf"
   run cups.log unshare -m sh -c 'mount --bind "$1/cups-pdf.conf" /etc/cups/cups-pdf.conf && exec cupsd -f -c "$1/cupsd.conf" -s "$1/cups-files.conf"' sh "$cups"
   for _ in $(seq 50); do lpstat -h "$cups/cups.sock" -r 2>/dev/null | grep -q "is running" && break; sleep 0.2; done
-  lpadmin -h "$cups/cups.sock" -p Caliber-PDF -E -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd >>"$appdata/cups.log" 2>&1
+  lpadmin -h "$cups/cups.sock" -p Caliber-PDF -E -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd -o PageSize=Letter >>"$appdata/cups.log" 2>&1
   lpadmin -h "$cups/cups.sock" -d Caliber-PDF >>"$appdata/cups.log" 2>&1
   echo "export CUPS_SERVER=localhost:$port"
 fi
