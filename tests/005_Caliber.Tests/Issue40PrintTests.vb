@@ -2,11 +2,14 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' The print queue of 005_Caliber/services.sh (issue 40): started for these tests with a settings folder and ports of
-' their own; what the program prints lands as PDF files in <settings folder>/Caliber/printed.
-Public Class PrintQueue
+' The stand-in services of 005_Caliber/services.sh (issue 40: the print queue, issue 47: the mail server), started for
+' the tests with a settings folder and ports of their own: what the program prints lands as PDF files in
+' <Folder>/Caliber/printed, the mail it sends in <Folder>/Caliber/mail/new.
+Public Class StandInServices
     Implements IDisposable
     Public ReadOnly Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "h40-print-" & Guid.NewGuid().ToString("N"))
+    Public ReadOnly SmtpPort As Integer = FreePort()
+    Private ReadOnly mCupsPort As Integer = FreePort()
     Private ReadOnly mScript As String
 
     Public Sub New()
@@ -27,12 +30,19 @@ Public Class PrintQueue
         End Get
     End Property
 
-    ' Waits (at most 30 s) for COUNT PDF files to land.
-    Public Function WaitFor(count As Integer) As String()
+    Public ReadOnly Property Mails As String()
+        Get
+            Dim dir = IO.Path.Combine(Folder, "Caliber/mail/new")
+            Return If(IO.Directory.Exists(dir), IO.Directory.GetFiles(dir), New String() {})
+        End Get
+    End Property
+
+    ' Waits (at most 30 s) for COUNT files to land.
+    Public Shared Function WaitFor(files As Func(Of String()), count As Integer) As String()
         Dim giveUp = Date.Now.AddSeconds(30)
-        Do While Printed.Length < count AndAlso Date.Now < giveUp : Threading.Thread.Sleep(250) : Loop
+        Do While files().Length < count AndAlso Date.Now < giveUp : Threading.Thread.Sleep(250) : Loop
         Threading.Thread.Sleep(500)
-        Return Printed
+        Return files()
     End Function
 
     ' The number of pages of a PDF file and whether they hold a picture (pdfinfo, pdfimages).
@@ -55,8 +65,8 @@ Public Class PrintQueue
         psi.EnvironmentVariables("XDG_CONFIG_HOME") = Folder
         psi.EnvironmentVariables("SENDGRID_HOST") = "http://localhost:1"
         psi.EnvironmentVariables.Remove("CUPS_SERVER")
-        psi.EnvironmentVariables("CALIBER_CUPS_PORT") = FreePort().ToString()
-        psi.EnvironmentVariables("CALIBER_SMTP_PORT") = FreePort().ToString()
+        psi.EnvironmentVariables("CALIBER_CUPS_PORT") = mCupsPort.ToString()
+        psi.EnvironmentVariables("CALIBER_SMTP_PORT") = SmtpPort.ToString()
         Dim p = Process.Start(psi)
         Dim text = p.StandardOutput.ReadToEnd()
         p.WaitForExit()
@@ -77,13 +87,13 @@ Public Class PrintQueue
 End Class
 
 Public Class Issue40PrintTests
-    Implements IClassFixture(Of LocalDatabase), IClassFixture(Of PrintQueue)
+    Implements IClassFixture(Of LocalDatabase), IClassFixture(Of StandInServices)
 
     Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
     Private ReadOnly mDB As LocalDatabase
-    Private ReadOnly mQueue As PrintQueue
+    Private ReadOnly mQueue As StandInServices
 
-    Public Sub New(db As LocalDatabase, queue As PrintQueue)
+    Public Sub New(db As LocalDatabase, queue As StandInServices)
         mDB = db
         mQueue = queue
         SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
@@ -120,9 +130,9 @@ Public Class Issue40PrintTests
                         f.btnTest.PerformClick()
                     End Using
                 End Sub)
-        Dim pdf = Assert.Single(mQueue.WaitFor(1))
-        Assert.Equal(1, PrintQueue.Pages(pdf))
-        Assert.True(PrintQueue.Images(pdf) >= 1)
+        Dim pdf = Assert.Single(StandInServices.WaitFor(Function() mQueue.Printed, 1))
+        Assert.Equal(1, StandInServices.Pages(pdf))
+        Assert.True(StandInServices.Images(pdf) >= 1)
     End Sub
 
 End Class
