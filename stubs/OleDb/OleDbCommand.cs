@@ -5,6 +5,7 @@ using System;
 using System.Collections;
 using System.ComponentModel;
 using System.Data.Common;
+using System.Linq;
 
 namespace System.Data.OleDb
 {
@@ -49,7 +50,7 @@ namespace System.Data.OleDb
         public override object ExecuteScalar() => Run(nameof(ExecuteScalar), b => b.ExecuteScalar(this));
         public new OleDbDataReader ExecuteReader() => ExecuteReader(CommandBehavior.Default);
         public new OleDbDataReader ExecuteReader(CommandBehavior behavior) =>
-            Run(nameof(ExecuteReader), b => new OleDbDataReader(b.ExecuteReader(this, behavior), _connection, behavior));
+            Run(nameof(ExecuteReader), b => new OleDbDataReader(b.ExecuteReader(this, behavior), _connection, behavior, b));
         protected override DbDataReader ExecuteDbDataReader(CommandBehavior behavior) => ExecuteReader(behavior);
 
         object ICloneable.Clone()
@@ -75,10 +76,12 @@ namespace System.Data.OleDb
         private readonly DbDataReader _inner;
         private readonly OleDbConnection _connection;
         private readonly CommandBehavior _behavior;
+        private readonly OleDbBackend _backend;
+        private string[] _names;
 
-        internal OleDbDataReader(DbDataReader inner, OleDbConnection connection, CommandBehavior behavior)
+        internal OleDbDataReader(DbDataReader inner, OleDbConnection connection, CommandBehavior behavior, OleDbBackend backend = null)
         {
-            _inner = inner; _connection = connection; _behavior = behavior;
+            _inner = inner; _connection = connection; _behavior = behavior; _backend = backend;
         }
 
         public override int Depth => _inner.Depth;
@@ -91,7 +94,7 @@ namespace System.Data.OleDb
         public override object this[string name] => GetValue(GetOrdinal(name));
 
         public override bool Read() => Guard(() => _inner.Read());
-        public override bool NextResult() => Guard(() => _inner.NextResult());
+        public override bool NextResult() { _names = null; return Guard(() => _inner.NextResult()); }
         public override void Close()
         {
             if (_inner.IsClosed) return;
@@ -101,7 +104,8 @@ namespace System.Data.OleDb
         protected override void Dispose(bool disposing) { if (disposing) Close(); base.Dispose(disposing); }
 
         public override DataTable GetSchemaTable() => _inner.GetSchemaTable();
-        public override string GetName(int ordinal) => _inner.GetName(ordinal);
+        public override string GetName(int ordinal) => _backend == null ? _inner.GetName(ordinal)
+            : (_names ?? (_names = _backend.ColumnNames(Enumerable.Range(0, _inner.FieldCount).Select(_inner.GetName).ToArray())))[ordinal];
         public override int GetOrdinal(string name) => _inner.GetOrdinal(name);
         public override string GetDataTypeName(int ordinal) => _inner.GetDataTypeName(ordinal);
         // The data host's tinyint (a System.Byte) is PostgreSQL's one-byte "char" (a procedure hands one over as <value>::"char"): it reads as a byte.

@@ -27,6 +27,8 @@ namespace System.Data.OleDb
         }
         public abstract DbTransaction BeginTransaction(IsolationLevel level);
         public abstract DataTable GetTables(object[] restrictions);
+        /// <summary>The names a reader gives for the columns that came back under these names.</summary>
+        public virtual string[] ColumnNames(string[] names) => names;
         public virtual void ChangeDatabase(string database) => throw new NotSupportedException("ChangeDatabase");
         public abstract void Dispose();
 

@@ -33,6 +33,37 @@ namespace System.Data.OleDb
             if (connectTimeout > 0) b.Timeout = Math.Min(connectTimeout, 1024);
             _cn = new NpgsqlConnection(b.ConnectionString);
             _cn.Open();
+            _declared = Declared.GetOrAdd(b.ConnectionString, _ => LoadDeclared());
+        }
+
+        private static readonly System.Collections.Concurrent.ConcurrentDictionary<string, (Dictionary<string, string[]> Lists, Dictionary<string, string> Names)> Declared =
+            new System.Collections.Concurrent.ConcurrentDictionary<string, (Dictionary<string, string[]>, Dictionary<string, string>)>();
+        private readonly (Dictionary<string, string[]> Lists, Dictionary<string, string> Names) _declared;
+
+        /// <summary>PostgreSQL gives the column names that a table or procedure declares unquoted (AlertID) in lower case,
+        /// SQL Server as declared: a result whose names are one of the declared lists (DeclaredColumnNames, written by
+        /// db/setup.sh) takes that list's names, else each name the spelling that most lists give it.</summary>
+        public override string[] ColumnNames(string[] names) =>
+            _declared.Lists.TryGetValue(string.Join(",", names).ToLowerInvariant(), out var list) ? list
+            : names.Select(n => _declared.Names.TryGetValue(n, out var s) ? s : n).ToArray();
+
+        private (Dictionary<string, string[]>, Dictionary<string, string>) LoadDeclared()
+        {
+            var lists = new Dictionary<string, string[]>();
+            var counts = new Dictionary<string, int>();
+            using (var cmd = new NpgsqlCommand("SELECT Names FROM DeclaredColumnNames", _cn))
+            using (var r = cmd.ExecuteReader())
+                while (r.Read())
+                {
+                    var list = r.GetFieldValue<string[]>(0);
+                    var key = string.Join(",", list).ToLowerInvariant();
+                    if (!lists.ContainsKey(key)) lists[key] = list;
+                    foreach (var n in list) counts[n] = counts.TryGetValue(n, out var c) ? c + 1 : 1;
+                }
+            var spelled = new Dictionary<string, string>();
+            foreach (var n in counts.OrderByDescending(kv => kv.Value).Select(kv => kv.Key))
+                if (!spelled.ContainsKey(n.ToLowerInvariant())) spelled[n.ToLowerInvariant()] = n;
+            return (lists, spelled);
         }
 
         public override string Database => _cn.Database;
