@@ -3717,6 +3717,19 @@ CREATE TABLE IF NOT EXISTS LateFeeExceptions (
   ExceptionType integer NOT NULL DEFAULT 0
 );
 
+-- The delinquency runs in progress, one row per association a run holds (SM_TryAcquireDelinquencyRunLock /
+-- SM_ReleaseDelinquencyRunLock); HolderPID is the database session that took it.
+CREATE TABLE IF NOT EXISTS DelinquencyRunLocks (
+  LockID serial PRIMARY KEY,
+  ClientID integer NOT NULL,
+  UserID integer,
+  HolderPID integer,
+  LockedAt timestamp DEFAULT LOCALTIMESTAMP,
+  ReleasedAt timestamp,
+  BatchID integer,
+  RunCompleted boolean
+);
+
 -- Delinquency letter batches and their letters (frmBatchReprint).
 CREATE TABLE IF NOT EXISTS DelinquencyPrintBatches (
   BatchID serial PRIMARY KEY,

@@ -1567,6 +1567,25 @@ RETURNS TABLE (BatchID integer) LANGUAGE sql AS $$
   RETURNING BatchID;
 $$;
 
+-- DelinquencyProcessing: "SM_TryAcquireDelinquencyRunLock" (@ClientIDs table of IDs, @UserID) -> the associations of the run
+-- that another run holds (Reason, BlockedBy, BlockedSince); when none, the run takes them all and no row comes back. A run
+-- holds them until "SM_ReleaseDelinquencyRunLock" (@ClientIDs, @UserID, @BatchID, @RunCompleted), or its session ends.
+CREATE OR REPLACE FUNCTION SM_TryAcquireDelinquencyRunLock(p_ClientIDs integer[], p_UserID integer)
+RETURNS TABLE (ClientID integer, Reason text, BlockedBy integer, BlockedSince timestamp) LANGUAGE plpgsql AS $$
+BEGIN
+  RETURN QUERY SELECT l.ClientID, 'InProgress'::text, l.UserID, l.LockedAt FROM DelinquencyRunLocks l
+    WHERE l.ClientID = ANY (p_ClientIDs) AND l.ReleasedAt IS NULL AND EXISTS (SELECT 1 FROM pg_stat_activity a WHERE a.pid = l.HolderPID);
+  IF NOT FOUND THEN
+    INSERT INTO DelinquencyRunLocks (ClientID, UserID, HolderPID) SELECT DISTINCT c, p_UserID, pg_backend_pid() FROM unnest(p_ClientIDs) c;
+  END IF;
+END $$;
+
+CREATE OR REPLACE FUNCTION SM_ReleaseDelinquencyRunLock(p_ClientIDs integer[], p_UserID integer, p_BatchID integer, p_RunCompleted boolean)
+RETURNS TABLE (ClientID integer) LANGUAGE sql AS $$
+  UPDATE DelinquencyRunLocks l SET ReleasedAt = LOCALTIMESTAMP, BatchID = p_BatchID, RunCompleted = p_RunCompleted
+  WHERE l.ClientID = ANY (p_ClientIDs) AND l.UserID = p_UserID AND l.ReleasedAt IS NULL RETURNING l.ClientID;
+$$;
+
 -- frmDelinquency / frmManualProcessReason: the reasons a delinquency may be processed by hand only.
 CREATE OR REPLACE FUNCTION LoadManualReasons()
 RETURNS TABLE (ManualReasonID integer, ManualProcessReason varchar) LANGUAGE sql AS $$
