@@ -224,7 +224,7 @@ namespace DevExpress.XtraTreeList
             Columns = new TreeListColumnCollection(this);
             Selection = new TreeListMultiSelection(this);
             OptionsView.Owner = this;
-            View.AfterSelect += (s, e) => { if (!syncing && e.Node?.Tag is TreeListNode n) { FocusedNode = n; if (!Selection.Contains(n)) { Selection.Clear(); Selection.Add(n); } } };
+            View.AfterSelect += (s, e) => { if (!syncing && e.Node?.Tag is TreeListNode n) { if (!Selection.Contains(n)) { Selection.Clear(); Selection.Add(n); } FocusedNode = n; } };
             View.BeforeExpand += (s, e) => { if (e.Node.Tag is TreeListNode n) { var a = new BeforeExpandEventArgs(n); BeforeExpand?.Invoke(this, a); e.Cancel = !a.CanExpand; foreach (var r in e.Node.Nodes.Cast<TreeNode>().Where(x => x.Tag == null).ToList()) r.Remove(); } };
             View.AfterExpand += (s, e) => { if (e.Node.Tag is TreeListNode n) { n.expanded = true; AfterExpand?.Invoke(this, new NodeEventArgs(n)); } };
             View.BeforeCollapse += (s, e) => { if (e.Node.Tag is TreeListNode n) { var a = new BeforeCollapseEventArgs(n); BeforeCollapse?.Invoke(this, a); e.Cancel = !a.CanCollapse; } };
