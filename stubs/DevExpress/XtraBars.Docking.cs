@@ -284,7 +284,12 @@ namespace DevExpress.XtraBars.Docking
             return p;
         }
 
-        void SetDock(System.Windows.Forms.DockStyle d) { base.Dock = d; }
+        /// <summary>Docks the panel; its fill container leaves the grip edge (the inner side) free, so the user can drag it.</summary>
+        void SetDock(System.Windows.Forms.DockStyle d)
+        {
+            base.Dock = d;
+            Padding = new Padding(d == System.Windows.Forms.DockStyle.Right ? Grip : 0, CaptionHeight, d == System.Windows.Forms.DockStyle.Left ? Grip : 0, d == System.Windows.Forms.DockStyle.Top ? Grip : 0);
+        }
 
         /// <summary>Puts the panel where its side and state say.</summary>
         internal void Place()
