@@ -277,6 +277,7 @@ Partial Public Class ucAdmin
                             End If
                             dRow("Posting Code ID") = xNullFunctions.sNull(lr.BankAccountNumber, 0, True)
                             dRow("LockboxCheckID") = xNullFunctions.iNull(lr.LockboxID, 0, True)
+                            dRow("RecordID") = lr.RecordID
                             dRow("LockboxCheckType") = lr.BankDataType
                             dRow("AccountNumber") = xNullFunctions.iNull(aRow("UnitAccountID"), 0, True)
                             ' The scheduler's description takes priority. When it is blank, this

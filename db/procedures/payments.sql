@@ -2218,12 +2218,13 @@ LANGUAGE sql AS $$
   RETURNING ReportID;
 $$;
 
--- 070: after posting, each lockbox record points at the AR transaction that names it (LockboxRecordID).
+-- 070: after posting, each lockbox record points at the AR transaction that names it (LockboxRecordID) and at its account.
 CREATE OR REPLACE FUNCTION FixLockboxRecordARTransactionMismatches()
 RETURNS void LANGUAGE sql AS $$
-  UPDATE LockboxRecords r SET ARTransactionID = t.ARTransactionID
+  UPDATE LockboxRecords r SET ARTransactionID = t.ARTransactionID, UnitAccountID = t.UnitAccountID
   FROM ARTransactions t
-  WHERE t.LockboxRecordID = r.RecordID AND NOT COALESCE(t.IsDeleted, false) AND r.ARTransactionID IS DISTINCT FROM t.ARTransactionID;
+  WHERE t.LockboxRecordID = r.RecordID AND NOT COALESCE(t.IsDeleted, false)
+    AND (r.ARTransactionID IS DISTINCT FROM t.ARTransactionID OR r.UnitAccountID IS DISTINCT FROM t.UnitAccountID);
 $$;
 
 -- 070 (DataVault / QUAVENO records): whether a bank's document (its type, parent id and bank
