@@ -96,7 +96,9 @@ Public Class frmMatchOwner
     Private Sub pbMain_SizeChanged(sender As Object, e As EventArgs) Handles pbMain.SizeChanged
         ' Sizes the form around the auto-sized check image. Width is the image plus the border.
         ' Height stacks grid, image and button bar plus the caption and border. For example, with
-        ' a 350 px image, grid 148 and bar 38, the client height is 536.
+        ' a 350 px image, grid 148 and bar 38, the client height is 536. Without an image (the box
+        ' only scaled with the form's font) the form keeps its own size.
+        If pbMain.Image Is Nothing Then Exit Sub
         Me.Width = pbMain.Width + (Me.Width - Me.ClientRectangle.Width)
         Me.Height = dgMain.Height + pbMain.Height + Panel1.Height + (Me.Height - Me.ClientRectangle.Height)
     End Sub
