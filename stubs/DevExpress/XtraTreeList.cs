@@ -322,6 +322,7 @@ namespace DevExpress.XtraTreeList
                 BeforeFocusNode?.Invoke(this, before);
                 if (!before.CanFocus) { syncing = true; try { View.SelectedNode = focused?.ViewNode; } finally { syncing = false; } return; }
                 var old = focused; focused = value;
+                if (!OptionsSelection.MultiSelect && value != null) Selection.Add(value);
                 syncing = true;
                 try { View.SelectedNode = value?.ViewNode; } finally { syncing = false; }
                 FocusedNodeChanged?.Invoke(this, new FocusedNodeChangedEventArgs(old, value));
