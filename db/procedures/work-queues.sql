@@ -2130,7 +2130,7 @@ CREATE VIEW ProblemViewerRow AS
       p.KBCatID, k.CategoryName::varchar AS CategoryName, p.KBItemID, i.ItemName::varchar AS ItemName, k.CategoryName::varchar AS MaintenanceType,
       p.InspectorID, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, ''))::varchar AS Inspector, p.VendorID,
       coalesce(v.CompanyName, v.VendorName)::varchar AS Vendor, p.AssignedTo, a.Name::varchar AS AssignedToName,
-      p.RequestedBy, p.RequestedBy::varchar AS colRequestedByString, p.Description, p.ProblemDate, p.ProblemDate AS ViolationDate,
+      p.RequestedBy, p.Description, p.ProblemDate, p.ProblemDate AS ViolationDate,
       CASE WHEN p.DeadlineDate > '1901-01-01' THEN p.DeadlineDate END AS DeadlineDate,
       p.Status, p.Print, la.ActionDate AS LastVActionDate, CASE WHEN la.Printed THEN NULL ELSE coalesce(la.TemplateName, p.PrintTemplateName) END::varchar AS TemplateName,
       coalesce(CASE WHEN la.DeadlineDate > '1901-01-01' THEN la.DeadlineDate END, CASE WHEN p.DeadlineDate > '1901-01-01' THEN p.DeadlineDate END,
