@@ -206,7 +206,7 @@ Partial Public Class frmDelinquencyViewer
 
                         dgComplex.ManualLoading = False
                     Else
-                        dgSimple.DataSource = mDS.Tables("D")
+                        SetDGDataSource_ThreadSafe(dgSimple, mDS.Tables("D"))
                     End If
 
                 End If
