@@ -51,6 +51,9 @@ namespace System.Data.OleDb
         {
             var lists = new Dictionary<string, string[]>();
             var counts = new Dictionary<string, int>();
+            // A database not made by db/setup.sh (one a test makes for itself) has no such lists: its names stay as they come.
+            using (var check = new NpgsqlCommand("SELECT to_regclass('declaredcolumnnames') IS NOT NULL", _cn))
+                if (!(bool)check.ExecuteScalar()) return (lists, new Dictionary<string, string>());
             using (var cmd = new NpgsqlCommand("SELECT Names FROM DeclaredColumnNames", _cn))
             using (var r = cmd.ExecuteReader())
                 while (r.Read())
