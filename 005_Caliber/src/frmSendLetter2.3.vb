@@ -48,9 +48,9 @@ Partial Public Class frmSendLetter2
                     al.Add(lr.EmailString)
                 ElseIf columnName = colType.Name Then
                     Select Case lr.RefType
-                        Case ObjectTypes.Contact
+                        Case ObjectTypes.ClientCoreContact
                             al.Add("Contact")
-                        Case ObjectTypes.ClientContact
+                        Case ObjectTypes.ClientCoreClientContact
                             al.Add("Client Contact")
                         Case ObjectTypes.Vendor
                             al.Add("Vendor")

@@ -39,8 +39,8 @@ Public Class Core
         UnitAccount = 5
         Contact = 6
         Employee = 7
-    ' Names the 005 (Caliber) files use.
-    TDClient = 8
+        ' Names the 005 (Caliber) files use.
+        TDClient = Client
         ' Names the 005 (Caliber) files use.
         Clients = Client
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.

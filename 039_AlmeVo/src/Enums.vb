@@ -53,8 +53,8 @@ Public Class Enums
         All = 0
         ACHOnly = 1
         NonACHOnly = 2
-    ' Names the 005 (Caliber) files use.
-    AllRecipients = All
+        ' Names the 005 (Caliber) files use.
+        AllRecipients = All
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         Both = All
         NonACH = NonACHOnly
@@ -186,8 +186,8 @@ Public Class Enums
         Pending = Open
         RequestCompleted = Completed
         RequestRejected = Rejected
-    ' Names the 005 (Caliber) files use.
-    New_Request = 4
+        ' Names the 005 (Caliber) files use.
+        New_Request = 4
     End Enum
 
     Public Enum AccountingRequestTypes
@@ -216,15 +216,15 @@ Public Class Enums
         FieldCorrection = 13
         CheckTracerOrStopPayment = 14
         Other = 15
-    ' Names the 005 (Caliber) files use.
-    Correct = 16
-    Dishonored_Return = 17
-    Dispute_Request = 18
-    Entry = 19
-    Modifiication_Request = 20
-    Return_Receipt_Request = 21
-    Reversal_Request = 22
-    Reverse = 23
+        ' Names the 005 (Caliber) files use.
+        Correct = 16
+        Dishonored_Return = 17
+        Dispute_Request = 18
+        Entry = 19
+        Modifiication_Request = 20
+        Return_Receipt_Request = 21
+        Reversal_Request = 22
+        Reverse = 23
     End Enum
 
     Public Enum AddressTypes
@@ -278,13 +278,13 @@ Public Class Enums
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
         Alliance_Association_Bank = Alliance
         Columbia_Bank = ColumbiaBank
-    ' Names the 005 (Caliber) files use.
-    AllianceAssociationBank = 22
-    AmericanBankersAssociation = 23
-    CENTRASTATE = 24
-    CitiBank = 25
-    PinPoint = 26
-    Truist = 27
+        ' Names the 005 (Caliber) files use.
+        AllianceAssociationBank = 22
+        AmericanBankersAssociation = 23
+        CENTRASTATE = 24
+        CitiBank = 25
+        PinPoint = 26
+        Truist = 27
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         ConnectLive = 28
         DataVault = 29
@@ -679,11 +679,11 @@ Public Class Enums
         RequestResolved = AccountingRequestResponse
         AREntryReceipt = 396
         NewRefundApprovalNeeded = 397
-    ' Names the 005 (Caliber) files use.
-    ARTransaction = 398
-    GeneralLedgerMovement = 399
-    MessageArrived = 400
-    Reconciliation = 401
+        ' Names the 005 (Caliber) files use.
+        ARTransaction = 398
+        GeneralLedgerMovement = 399
+        MessageArrived = MessageToUser
+        Reconciliation = 401
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         Invoice_AP_Approval_Requested = 402
         Invoice_Board_Approval_Requested = 403
@@ -769,9 +769,9 @@ Public Class Enums
         AccountRequest = AccountingRequest
         AccountRequestResponse = AccountingRequestResult
         Request = AccountingRequest
-    ' Names the 005 (Caliber) files use.
-    Caliber = 22
-    ManualEntry = 23
+        ' Names the 005 (Caliber) files use.
+        Caliber = 22
+        ManualEntry = 23
     End Enum
 
     Public Enum AppliedPaymentSorting
@@ -940,11 +940,11 @@ Public Class Enums
         MaterialAsset = 3
         ' Names the 005 (Caliber) files use.
         Real_Estate = 4
-    ' Names the 005 (Caliber) files use.
-    Banking = BankingAsset
-    Billable = BillableAsset
-    MaterialsAndSupplies = MaterialAsset
-    Reserves = ReserveAsset
+        ' Names the 005 (Caliber) files use.
+        Banking = BankingAsset
+        Billable = BillableAsset
+        MaterialsAndSupplies = MaterialAsset
+        Reserves = ReserveAsset
         ' Names the 005 (Caliber) files use.
         Collateral = 5
         Drawdown = 6
@@ -970,9 +970,9 @@ Public Class Enums
         AccrualBasis = Accrual
         Accrual_Basis = Accrual
         AccruedBasis = Accrual
-    ' Names the 005 (Caliber) files use.
-    CashBased = Cash
-    GAP = Accrual
+        ' Names the 005 (Caliber) files use.
+        CashBased = Cash
+        GAP = Accrual
     End Enum
     ''' <summary>
     ''' These flags indicate assignment permissions for the membership of a user group.
@@ -1208,12 +1208,12 @@ Public Class Enums
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
         ARClosing = AR
         Accounts_Receivable = AR
-    ' Names the 005 (Caliber) files use.
-    ARClose = 11
-    A_RClosed = 12
-    Applications = 13
-    MGLClosing = 14
-    Month = 15
+        ' Names the 005 (Caliber) files use.
+        ARClose = 11
+        A_RClosed = 12
+        Applications = 13
+        MGLClosing = 14
+        Month = 15
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         Central = 16
         MonthEnd = 17
@@ -1362,10 +1362,10 @@ Public Class Enums
         ThreeByNine = 17
         ThreeByTwelve = 18
         ThreeSeven = 19
-    ' Names the 005 (Caliber) files use.
-    CouponBookHalf = 20
-    LargeWithStub = 21
-    Letter = 22
+        ' Names the 005 (Caliber) files use.
+        CouponBookHalf = 20
+        LargeWithStub = 21
+        Letter = 22
         ' Names the 005 (Caliber) files use.
         A4 = 23
         LargeCoupon = Large
@@ -1422,22 +1422,22 @@ Public Class Enums
         ' Names the BelteLin (070) files use.
         ACHCoupon = 31
         ACHReturnCoupon = 32
-        BBT_Style = 33
+        BBT_Style = BBandT
         BankACountBAM080051 = 34
         BankACountBAM08008_009 = 35
         BaseBridge = 36
         CNT = 37
-        CentennialBankStyle = 38
+        CentennialBankStyle = CentennialBank
         Client = 39
         ClientCoupon = 40
         CsvCityNationalBank = 41
-        HOAMailers = 42
-        HoaMailersStyle = 43
-        LetterStreamStyle = 44
-        OptimalCoupons = 45
+        HOAMailers = HOAMailersCoupon
+        HoaMailersStyle = HOAMailersCoupon
+        LetterStreamStyle = LetterStream
+        OptimalCoupons = OptimalOutsourcing
         OptimalOutsourcingStyle = OptimalOutsourcing ' the client setting frmRunCoupons opens the Optimal coupon list for
-        OptimalOutsourcingStyleAdvanced = 47
-        PagePerPageStyle = 48
+        OptimalOutsourcingStyleAdvanced = OptimalOutsourcingAdvancedGRG
+        PagePerPageStyle = PagePerPageCoupons
         Print = 49
         SER = 50
         SouthDataStatement = 51
@@ -1445,7 +1445,7 @@ Public Class Enums
         SouthDataStyleCSV = 53
         SouthDataStylePAN = 54
         SouthDataStylePanAlt = 55
-        SouthDataStyleQrCode = 56
+        SouthDataStyleQrCode = SouthDataCouponQrCode
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
         BAC = 57
         BankACount = 58
@@ -1480,17 +1480,17 @@ Public Class Enums
         Sungard = 87
         Universal = 88
         WebROC = 89
-    ' Names the 005 (Caliber) files use.
-    BBTCloud = 90
-    BankACountWorkFiles = 91
-    BriteCount = 92
-    OptimalOutsourcingVendor = 93
-    PPPPanini = 94
-    PPPlain = 95
-    Panini = 96
-    PaniniVendor = 97
-    SDStatement = 98
-    SDStatementIncVendorAuth = 99
+        ' Names the 005 (Caliber) files use.
+        BBTCloud = 90
+        BankACountWorkFiles = 91
+        BriteCount = 92
+        OptimalOutsourcingVendor = 93
+        PPPPanini = 94
+        PPPlain = 95
+        Panini = 96
+        PaniniVendor = 97
+        SDStatement = 98
+        SDStatementIncVendorAuth = 99
     End Enum
 
     ''' <summary>
@@ -1616,14 +1616,14 @@ Public Class Enums
         RentalGroups = RentalGroup
         _Home = Home
         Tasks = 10
-    ' Names the 005 (Caliber) files use.
-    AcctHome = 11
-    ClientHome = 12
-    Contacts = 13
-    DivTasks = 14
-    DivisionHome = 15
-    GroupHome = 16
-    YourWOModule = 17
+        ' Names the toolbox menu (005 frmToolboxMenu) tests for the dashboards that raise it.
+        AcctHome = Account
+        ClientHome = Client
+        Contacts = CompanyMgmtHome
+        DivTasks = CompanyMgmtClientAccount
+        DivisionHome = Division
+        GroupHome = Group
+        YourWOModule = Home
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         DailyOps = 18
         MGMTGroup = CompanyMgmtGroup
@@ -1828,8 +1828,8 @@ Public Class Enums
         InheritFromTransactions = UseSpecified
         ' Names the 005 (Caliber) files use.
         SpecifiedCostCenter = UseSpecified
-    ' Names the 005 (Caliber) files use.
-    Specific = UseSpecified
+        ' Names the 005 (Caliber) files use.
+        Specific = UseSpecified
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         AlwaysUsePrimaty = 2
         None = 3
@@ -1856,8 +1856,8 @@ Public Class Enums
         UnitName = lastname
         NextDateToBill = 7
         Status = 8
-    ' Names the 005 (Caliber) files use.
-    AcctNum = accountnumber
+        ' Names the 005 (Caliber) files use.
+        AcctNum = accountnumber
     End Enum
 
     Public Enum DelinquencyMailingTypes
@@ -1910,8 +1910,8 @@ Public Class Enums
         Coding = 7
         Fax = 8
         ISPMB = 9
-    ' Names the 005 (Caliber) files use.
-    Postal = Mail
+        ' Names the 005 (Caliber) files use.
+        Postal = Mail
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         EmailAndPrint = Both
         ' No delivery chosen yet (005 forms).
@@ -1965,8 +1965,8 @@ Public Class Enums
         DocMergeAttachWord = PDF + 1
         ' Names the 005 (Caliber) files use.
         ExcelVersion2007 = 3
-    ' Names the 005 (Caliber) files use.
-    HTML = 4
+        ' Names the 005 (Caliber) files use.
+        HTML = 4
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         EMAIL = 5
     End Enum
@@ -2105,10 +2105,10 @@ Public Class Enums
         States_NewRecord = [New]
         ' frmUsers saves a record that tsbNew set to States_NewRecord as a new one.
         Save = [New]
-    ' Names the 005 (Caliber) files use.
-    addState = Creating
-    editState = Edit
-    nulState = None
+        ' Names the 005 (Caliber) files use.
+        addState = Creating
+        editState = Edit
+        nulState = None
     End Enum
 
     Public Enum Frequencies
@@ -2278,8 +2278,8 @@ Public Class Enums
         ARCheck = Check
         CheckImage = CheckImageFrontPayment
         Remittance = 4
-    ' Names the 005 (Caliber) files use.
-    Item = 5
+        ' Names the 005 (Caliber) files use.
+        Item = 5
         ' The check front the lockbox process keeps (005 forms).
         CheckFrontLockboxProcessDocument = Check
     End Enum
@@ -2326,8 +2326,8 @@ Public Class Enums
         BANK = 28
         ' Names the 005 (Caliber) files use.
         Custom_File = CustomOutput
-    ' Names the 005 (Caliber) files use.
-    RealPageF1 = 29
+        ' Names the 005 (Caliber) files use.
+        RealPageF1 = 29
     End Enum
 
     ''' <summary>
@@ -2354,8 +2354,8 @@ Public Class Enums
         Banking = BankFile
         Jenark = 15
         None = 16
-    ' Names the 005 (Caliber) files use.
-    Alliance = 17
+        ' Names the 005 (Caliber) files use.
+        Alliance = 17
     End Enum
 
     ''' <summary>
@@ -2642,9 +2642,9 @@ Public Class Enums
         ParkingPermit = 28
         Transfer = 29
         UnitPermit = 30
-    ' Names the 005 (Caliber) files use.
-    AP = 31
-    Accounting = 32
+        ' Names the 005 (Caliber) files use.
+        AP = 31
+        Accounting = 32
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         Account = UnitAccount
         PrimaryContact = 33
@@ -2731,13 +2731,13 @@ Public Class Enums
         ModeEditwithchanges = Modified
         oChanged = Modified
         oLoaded = NoChange
-    ' Names the 005 (Caliber) files use.
-    AddingNew = 5
-    AlreadyExists = 6
-    NA = 7
-    Saved = 8
-    UnInitialized = 9
-    Unstable_Unchanged = 10
+        ' Names the 005 (Caliber) files use.
+        AddingNew = [New]
+        AlreadyExists = NoChange
+        NA = 7
+        Saved = 8
+        UnInitialized = 9
+        Unstable_Unchanged = NoChange
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         New_Object = [New]
         Untouched = NoChange
@@ -2997,18 +2997,18 @@ Public Class Enums
         [Property] = 424
         Title = 425
         tACCT = 426
-    ' Names the 005 (Caliber) files use.
-    ARType_Unit_Hidden = 427
-    CalBill = 428
-    ClientCoreClientContact = 429
-    ClientCoreContact = 430
-    ClientGL = 431
-    EscrowDoc = 432
-    EscrowDocTemplate = 433
-    LetterHeadDocument = 434
-    ObjOwner = 435
-    RootItem = 436
-    UnitCouponBookAccount = 437
+        ' Names the 005 (Caliber) files use.
+        ARType_Unit_Hidden = 427
+        CalBill = 428
+        ClientCoreClientContact = ClientContact
+        ClientCoreContact = Contact
+        ClientGL = 431
+        EscrowDoc = 432
+        EscrowDocTemplate = 433
+        LetterHeadDocument = 434
+        ObjOwner = 435
+        RootItem = 436
+        UnitCouponBookAccount = 437
         ' The AP check printing wrapper (041 OldWrapper) logs its errors under this.
         APCheckPrinting
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
@@ -3233,21 +3233,21 @@ Public Class Enums
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
         Credit = 13
         CreditPayments = 14
-    ' Names the 005 (Caliber) files use.
-    ACHIAT = 15
-    CentralDispersing = 16
-    CreditAdjustment = 17
-    NEFTADaily = 18
-    NEFTAMonthCheck = 19
-    NEFTAWeekCheck = 20
-    ThirdParty = 21
-    UnitAccountACH = 22
+        ' Names the 005 (Caliber) files use.
+        ACHIAT = 15
+        CentralDispersing = 16
+        CreditAdjustment = 17
+        NEFTADaily = 18
+        NEFTAMonthCheck = 19
+        NEFTAWeekCheck = 20
+        ThirdParty = 21
+        UnitAccountACH = 22
         ' Names the program's (005) invoice payment forms use.
         None = 23
         ACH_Manual = 24
-        ACH_Transfer = 25
-        Electronic_Manual = 26
-        Electronic_Web = 27
+        ACH_Transfer = ACH
+        Electronic_Manual = Avid
+        Electronic_Web = Veltalix
         International_Wire = 28
         Letter_Of_Credit = 29
         Wire_Overseas = 30
@@ -3404,15 +3404,15 @@ Public Class Enums
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
         AP = 12
         ARepay = 13
-        CreditOnly = 14
+        CreditOnly = Credit
         CreditRevenue = 15
-        DebitOnly = 16
+        DebitOnly = Charge
         InvoiceReference = 17
         Miscellaneous = 18
         [Return] = 19
         zObjects = 20
-    ' Names the 005 (Caliber) files use.
-    Receivable = 21
+        ' Names the 005 (Caliber) files use.
+        Receivable = 21
         ' More posting code kinds the 005 forms (g4's) name.
         ValidCredit = Credit
         Refund = 22
@@ -3450,8 +3450,8 @@ Public Class Enums
         MaintenanceProblem = 2
         Delinquency = 3
         Architectural = 4
-    ' Names the 005 (Caliber) files use.
-    PrintFromMiscellaneous = 5
+        ' Names the 005 (Caliber) files use.
+        PrintFromMiscellaneous = 5
         ' A letter printed for no unit account (005 frmNFSWizard).
         NotUnitAccount = None
     End Enum
@@ -3474,8 +3474,8 @@ Public Class Enums
         CheckPrinting = Check
         Checks = Check
         Payment = Check
-    ' Names the 005 (Caliber) files use.
-    Statement = 6
+        ' Names the 005 (Caliber) files use.
+        Statement = 6
         ' Names the 005 (Caliber) files use.
         Coupons = Coupon
         Form1096 = Irs1096
@@ -3518,9 +3518,9 @@ Public Class Enums
         MailingDivison = 14
         MultiService = 15
         Signature = 16
-    ' Names the 005 (Caliber) files use.
-    BankACountWorkFiles = 17
-    PDF = 18
+        ' Names the 005 (Caliber) files use.
+        BankACountWorkFiles = 17
+        PDF = 18
     End Enum
 
 
@@ -3550,9 +3550,9 @@ Public Class Enums
         Newspaper
         StoppedBy
         Other
-    ' Names the 005 (Caliber) files use.
-    RentalMagazine = Magazine
-    StoppedByOfficeOrSawProperty = StoppedBy
+        ' Names the 005 (Caliber) files use.
+        RentalMagazine = Magazine
+        StoppedByOfficeOrSawProperty = StoppedBy
     End Enum
 
     ''' <summary>
@@ -4128,11 +4128,11 @@ Public Class Enums
         _ChartsHome = Home
         DashboardReports = 4
         RentalOps = 5
-    ' Names the 005 (Caliber) files use.
-    ClientLevel = Client
-    CorpAccountingLevel = CorporateAccounting
-    HomeLevel = Home
-    ManagementCompanyLevel = 6
+        ' Names the 005 (Caliber) files use.
+        ClientLevel = Client
+        CorpAccountingLevel = CorporateAccounting
+        HomeLevel = Home
+        ManagementCompanyLevel = 6
     End Enum
 
     Public Enum RequestedBy
@@ -4261,8 +4261,8 @@ Public Class Enums
         SmartStreetAutoUpload = 3
         TALBEROAutomated = 4
         UploadViaAPI = 5
-    ' Names the 005 (Caliber) files use.
-    FTPS = FTPoverSSL
+        ' Names the 005 (Caliber) files use.
+        FTPS = FTPoverSSL
         ' Names the scheduler settings forms (084) use.
         FTPFileLocation = FTPoverSSL
         ServerFileLocation = LocalFile
@@ -4534,35 +4534,35 @@ Public Class Enums
         PhoneNumber
         VendorTaxIDNumber
         Block
-    ' Names the search results form (005 frmSearchResults) uses: those of a search the toolbox offers are that search's
-    ' position in its list (a custom field search is -1).
-    AdditionalAcctNumber = AccountNumber2
-    CFData = -1
-    CaptiveInsurer = 34
-    CheckNumber_AP = CheckNumberAP
-    CheckNumber_AR = CheckNumberAR
-    ClientContacts = PhoneNumber
-    ClientContactsEmail = 38
-    ClientEmail = EmailAddress
-    Client_Master = 40
-    Clients = Client
-    Clients_And_SubClients = ClientCode
-    CodeNumber = SecurityCode
-    CorporateCaptive = 44
-    Divisions = Division
-    Divisions_Master = 46
-    Groups_And_CorpCaptives = GroupCode
-    Invoices = InvoiceNumber
-    MailingAddress = OwnerMailingAddress1
-    Maintenance = WorkOrderNumber
-    PendingActivations = 51
-    PlateNumber = VehicleLicense
-    SerialNumber = PassBadgeKey
-    SubClients = 54
-    TaxID_Vendors = VendorTaxIDNumber
-    UnitAddress = StreetAddress
-    Vendors_Manage = VendorName
-    Violations = ViolationNumber
+        ' Names the search results form (005 frmSearchResults) uses: those of a search the toolbox offers are that search's
+        ' position in its list (a custom field search is -1).
+        AdditionalAcctNumber = AccountNumber2
+        CFData = -1
+        CaptiveInsurer = OwnerLastName1
+        CheckNumber_AP = CheckNumberAP
+        CheckNumber_AR = CheckNumberAR
+        ClientContacts = PhoneNumber
+        ClientContactsEmail = 38
+        ClientEmail = EmailAddress
+        Client_Master = 40
+        Clients = Client
+        Clients_And_SubClients = ClientCode
+        CodeNumber = SecurityCode
+        CorporateCaptive = ContactLastName
+        Divisions = Division
+        Divisions_Master = 46
+        Groups_And_CorpCaptives = GroupCode
+        Invoices = InvoiceNumber
+        MailingAddress = OwnerMailingAddress1
+        Maintenance = WorkOrderNumber
+        PendingActivations = ContactMailingAddress
+        PlateNumber = VehicleLicense
+        SerialNumber = PassBadgeKey
+        SubClients = OwnerFirstName1
+        TaxID_Vendors = VendorTaxIDNumber
+        UnitAddress = StreetAddress
+        Vendors_Manage = VendorName
+        Violations = ViolationNumber
     End Enum
 
     ''' <summary>
@@ -4622,8 +4622,8 @@ Public Class Enums
         ByMailingAddress = MailingAddress
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
         UnitNumber = 6
-    ' Names the 005 (Caliber) files use.
-    OwnerName = OwnerLastName
+        ' Names the 005 (Caliber) files use.
+        OwnerName = OwnerLastName
     End Enum
 
     Public Enum StatementFrequencies
@@ -4663,20 +4663,20 @@ Public Class Enums
         GenerateDataVaultAutomatedValidations
         DataVaultAccountRequestUpdate
         RequestChargebacks
-    ' Names the 005 (Caliber) files use.
-    ACHItemsEmail = AutoApplicationOfPayments
-    APPtoDDA = GenerateACHFiles
-    AutoRec = AutoReconciliationFile
-    AutomatedCDAP = AutomatedBankingIntegration
-    BankStatementImport = RetrieveBankStatements
-    CaliberAuto = 24
-    CaliberAutoExce = 25
-    CouponQueue_Email = GenerateCouponQueueFiles
-    FileProcessingPAYPurgeE = 27
-    FileProcessingPurgeE = 28
-    FileProcessingSysPurgeE = 29
-    LockboxEmail = GenerateValidationFiles
-    PositivePayDownload = GeneratePositivePayOutput
+        ' Names the 005 (Caliber) files use.
+        ACHItemsEmail = AutoApplicationOfPayments
+        APPtoDDA = GenerateACHFiles
+        AutoRec = AutoReconciliationFile
+        AutomatedCDAP = AutomatedBankingIntegration
+        BankStatementImport = RetrieveBankStatements
+        CaliberAuto = 24
+        CaliberAutoExce = 25
+        CouponQueue_Email = GenerateCouponQueueFiles
+        FileProcessingPAYPurgeE = 27
+        FileProcessingPurgeE = 28
+        FileProcessingSysPurgeE = 29
+        LockboxEmail = GenerateValidationFiles
+        PositivePayDownload = GeneratePositivePayOutput
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         AccountReconciliation = 32
         ' Names the scheduler settings forms (084) use.
@@ -4699,12 +4699,12 @@ Public Class Enums
     Public Enum TemplateRecipientTypes
         Contact
         Vendor
-    ' Names the 005 (Caliber) files use.
-    BestEx = 2
-    Investor = 3
-    Loan = 4
-    Standard_Email = 5
-    User = 6
+        ' Names the 005 (Caliber) files use.
+        BestEx = 2
+        Investor = 3
+        Loan = 4
+        Standard_Email = 5
+        User = 6
     End Enum
 
     Public Enum TemplateUsageTypes
@@ -4720,15 +4720,15 @@ Public Class Enums
         Move
         ' The report group form (089) loads the templates of every usage.
         All = -1
-    ' Names the 005 (Caliber) files use.
-    ArchitecturalLetter = 9
-    DelinquencyLetter = 10
-    Email = 11
-    EscrowDocument = 12
-    MaintenanceCompanyInvoice = 13
-    MiscellaneousLetter = 14
-    StandardLetters = 15
-    ViolationLetter = 16
+        ' Names the 005 (Caliber) files use.
+        ArchitecturalLetter = Architectural
+        DelinquencyLetter = Delinquency
+        Email = 11
+        EscrowDocument = EscrowDocuments
+        MaintenanceCompanyInvoice = MaintenanceCompany
+        MiscellaneousLetter = Miscellaneous
+        StandardLetters = 15
+        ViolationLetter = Violation
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         EmailAndLetter = 17
         ' The letters after a deposit (005 frmNFSWizard).
@@ -4844,10 +4844,10 @@ Public Class Enums
         BulkModule = 24
         JournalEntries = 25
         Standard = 26
-    ' Names the 005 (Caliber) files use.
-    Payable = 27
-    SentToiColligo = 28
-    System = 29
+        ' Names the 005 (Caliber) files use.
+        Payable = 27
+        SentToiColligo = 28
+        System = 29
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         Caliber = 30
         ' More sources the 005 forms (g4's) name.
@@ -5125,16 +5125,16 @@ Public Class Enums
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
         Prepared = 57
         Updated = 58
-    ' Names the 005 (Caliber) files use.
-    APApproval = 59
-    AutomaticPost = 60
-    BdApproved = 61
-    BoardApproval = 62
-    CreateInvoice = 63
-    ManagerApproval = 64
-    Posted = 65
-    Processed = 66
-    Ready2Pay = 67
+        ' Names the 005 (Caliber) files use.
+        APApproval = 59
+        AutomaticPost = 60
+        BdApproved = 61
+        BoardApproval = 62
+        CreateInvoice = 63
+        ManagerApproval = 64
+        Posted = 65
+        Processed = 66
+        Ready2Pay = 67
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         ManagerApproved = ManagerApprovedFlagWasSet
         PostedToGL = PostedToGLFlagWasSet
