@@ -75,7 +75,7 @@ Public Class Issue46EnumTests
     ' account opened): its $200.00 charge is listed and the balance line shows it.
     <Fact>
     Public Sub RentalOwnerLedger_ListsTheChargeAndItsBalance()
-        Dim rows As Integer = -1, balance As String = ""
+        Dim rows As Integer = -1, balance As String = "", ticks As Integer = 0
         Sta.Run(Sub()
                     Caliber.Globals.fMain = New Caliber.frmMain()
                     Caliber.Globals.gCore.LoadStubs()
@@ -84,7 +84,9 @@ Public Class Issue46EnumTests
                     Using host As New Form(), summary As New Caliber.frmUnitAccountTransactionAccounts(),
                           closing As Timer = Closer(Sub()
                                                         Dim d = Application.OpenForms.OfType(Of Caliber.frmRentalUnitTransactionAccount)().FirstOrDefault(Function(f) f.Visible)
-                                                        If d Is Nothing OrElse CType(Member(d, "lblTodaysBal"), Control).Text.Contains("9,999.99") Then Return
+                                                        If d Is Nothing Then Return
+                                                        ticks += 1
+                                                        If CType(Member(d, "lblTodaysBal"), Control).Text.Contains("9,999.99") AndAlso ticks < 40 Then Return
                                                         rows = CType(Member(d, "SourceDT"), DataTable).Rows.Count
                                                         balance = CType(Member(d, "lblTodaysBal"), Control).Text
                                                         d.Close()
@@ -239,12 +241,12 @@ Public Class Issue46EnumTests
                     End Using
                 End Sub)
         Dim paid As New DataTable
-        Using cn As New OleDb.OleDbConnection(mDB.Data.ConnectionString), cmd As New OleDb.OleDbCommand("SELECT p.PaymentType, p.Printed FROM Payments p JOIN AppliedPaymentsAP a ON a.PaymentID = p.PaymentID JOIN Invoices i ON i.InvoiceID = a.InvoiceID WHERE i.InvoiceNumber = ?", cn)
+        Using cn As New OleDb.OleDbConnection(mDB.Data.ConnectionString), cmd As New OleDb.OleDbCommand("SELECT p.PaymentType, p.Printed, p.CheckNumber FROM Payments p JOIN AppliedPaymentsAP a ON a.PaymentID = p.PaymentID JOIN Invoices i ON i.InvoiceID = a.InvoiceID WHERE i.InvoiceNumber = ?", cn)
             cmd.Parameters.Add(AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.VarChar, "GL-1002", "@n"))
             cn.Open()
             Call New OleDb.OleDbDataAdapter(cmd).Fill(paid)
         End Using
-        Assert.Equal({"-9|False"}, paid.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & "|" & r(1)).ToArray())
+        Assert.Equal({"-9|False|0"}, paid.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & "|" & r(1) & "|" & r(2)).ToArray())
     End Sub
 
     ' A dialog the payment run opens is answered as a user does: the date and print dialogs with their
