@@ -212,7 +212,7 @@ namespace DevExpress.XtraGrid.Views.Base
             foreach (PropertyDescriptor p in props)
             {
                 if (typeof(IList).IsAssignableFrom(p.PropertyType) && p.PropertyType != typeof(byte[])) continue;
-                var c = new GridColumn { FieldName = p.Name, Name = "col" + p.Name, Caption = p.DisplayName };
+                var c = new GridColumn { FieldName = p.Name, Name = "col" + p.Name.Replace(" ", ""), Caption = p.DisplayName }; // as the suite names them: "Client Name" -> colClientName
                 Columns.Add(c);
                 c.VisibleIndex = i++;
             }
@@ -1171,6 +1171,8 @@ namespace DevExpress.XtraGrid.Views.Grid
                 if (!RaiseValidatingEditor(ref v)) return;
                 int h = HandleOfGridRow(e.RowIndex);
                 if (h == GridControl.NewItemRowHandle && newRow == null) AddNewRow();
+                // a lookup cell's value is picked as from its drop-down: the column editor's CloseUp (which may change or refuse it)
+                if (c.ColumnEdit is RepositoryItemLookUpEdit cl) { var cu = new DevExpress.XtraEditors.Controls.CloseUpEventArgs(v); cl.RaiseCloseUp(ActiveEditor ?? this, cu); if (!cu.AcceptValue) return; v = cu.Value; }
                 pushing = true; // the editor's value is being posted: a PostEditor from a handler has nothing more to post
                 try { SetRowCellValue(h, c, v); } finally { pushing = false; }
             };
@@ -1236,6 +1238,8 @@ namespace DevExpress.XtraGrid.Views.Grid
             g.KeyPress += (s, e) => RaiseKeyPress(e);
             g.GotFocus += (s, e) => RaiseFocus(true);
             g.LostFocus += (s, e) => RaiseFocus(false);
+            // a row typed into the new item row is entered when the focus leaves the grid (Tab past its last cell, a button)
+            g.Leave += (s, e) => { if (newRow != null && FocusedRowHandle == GridControl.NewItemRowHandle) UpdateCurrentRow(); };
             g.Scroll += (s, e) =>
             {
                 if (e.ScrollOrientation != ScrollOrientation.VerticalScroll) return;
