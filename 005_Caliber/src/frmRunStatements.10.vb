@@ -843,13 +843,14 @@ Partial Public Class frmRunStatements
                         End If
 
                         ' The worker count is capped at the value from LoadMaxThreads.
-                        Dim sClientNote As String = "", sRemitAddress As String = "", sPayableTo As String = "", iStatementCount As Integer = 0
                         Parallel.For(0, candidateClients.Count, New ParallelOptions() With {.MaxDegreeOfParallelism = maxThreads},
                             Sub(i)
 
                                 Dim r = candidateClients(i)
+                                ' Each iteration (thread) its own error messages, note, remit lines and count: nothing after the loop reads them.
+                                Dim erMsg As String = "", eMsg As String = "", sClientNote As String = "", sRemitAddress As String = "", sPayableTo As String = "", iStatementCount As Integer = 0
                                 ProcessGroup(i, AdditionalByteDocuments, batchStatements, bLimitToMinMax, dmin, dmax, bHardCopiesForAll, bSavePDF, bIgnoreHold, bSendEmailStatements, bIncludeEmailStatements, wf, wfClientFiles, gCO, gOptionDoubleNames,
-                                             wftempFiles, TDA, tBalAcctIDs, sErrorString, TAPC, BeginDateOverride, EndDateOverride, dueDateoverride, bPDFasInvoices, bOverrideMailMatrix, sCouponNote, StatementObject, sFileName, sErrorString,
+                                             wftempFiles, TDA, tBalAcctIDs, erMsg, TAPC, BeginDateOverride, EndDateOverride, dueDateoverride, bPDFasInvoices, bOverrideMailMatrix, sCouponNote, StatementObject, sFileName, eMsg,
                                              sAchStatementNote, sClientNote, iStatementCount, statementtotalCount, dlgBank, drCouponSetting, pdfwDoc, pdfwCopy, OptimalData, BACStatementData, LetterStreamData, SWDXMLData, PPPData,
                                              sCouponOutputPrefix, ErrorList, CoupontypeID, wbankclientcode, clientSuffix, Maxdatacount, EmailAlerts, ClientBankAccts, sRemitAddress, sPayableTo, Provider,
                                              bincludecoupon And bClientBankCouponSetting, ClientData, TransData, curStateLateFee, curStateLateFeePercentage, iStateLateDays, bStateZeroBalance, bStateACH, mailcode, couponcode,
