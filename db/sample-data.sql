@@ -21,8 +21,7 @@ INSERT INTO Divisions (Name) VALUES ('Springfield Office');
 
 -- Role 1: the management company's administrator, with every role property that the main window
 -- (SetMenusBasedOnRoles) and the forms check, but the limiting ones ("(limited)", "Division
--- Administrator"); "Corporate Accounting Administrator", which the company object (MgmtCo) reads
--- to turn on corporate accounting whatever the company's setting, is left to that setting. Role 2: a community manager who may see an association's information and
+-- Administrator"). Role 2: a community manager who may see an association's information and
 -- vendors and change homeowner contacts and unit information only in part.
 INSERT INTO Roles (RoleName) VALUES ('Administrator'), ('Community Manager');
 INSERT INTO RoleProperties (RolePropertyName) VALUES
@@ -69,6 +68,7 @@ INSERT INTO RoleProperties (RolePropertyName) VALUES
   ('Client Transaction Accounts'),
   ('Client Vendors'),
   ('Closing Periods'),
+  ('Corporate Accounting Administrator'),
   ('Create Invoices'),
   ('Delete Account Documents'),
   ('Delete Action History'),
@@ -801,11 +801,11 @@ UPDATE ARTransactions SET BatchID = 2 WHERE ClientID = 2 AND Description = 'Mont
 UPDATE ARTransactions SET BatchID = 3 WHERE ClientID = 1 AND Description = 'Payment' AND PostingDate IN ('2026-01-10', '2026-01-15');
 UPDATE BillingRuns SET BatchID = ClientID WHERE RunDate = '2026-01-01';
 -- Corporate accounting: the management company's own books as the corporate accounting client (MainModule 5, the
--- module LoadCorporateClient looks for), corporate accounting turned on, its accounts, cost center and posting codes, a
+-- module LoadCorporateClient looks for; the administrator's role property "Corporate Accounting Administrator" turns
+-- corporate accounting on), its accounts, cost center and posting codes, a
 -- corporate transaction account (IsCorpAcctTA) linked to Harbor View Rentals and used by the management fee billing
 -- record, and the management fees of January and February charged to Harbor View (UnitAccountID: minus the association's
 -- ClientID), posted in a corporate accounting batch, with its payment of January's fee applied to it.
-UPDATE MgmtCoSettings SET AllowCompanyMgmt = true, AllowCorporateAccountingCharges = true;
 INSERT INTO Clients (ClientName, LegalName, ClientCode, FYStartMonth, DivisionID, MainModule, ManagerID, CostCenters, EIN,
                      BillingAddress1, BillingCity, BillingState, BillingZip) VALUES
   ('Lakeside Corporate', 'Lakeside Property Management LLC', 'LPM', 1, 1, 5, 1, true, '93-1000009', '100 Harbor Way', 'Springfield', 'OR', '97477');
