@@ -738,22 +738,29 @@ LANGUAGE sql AS $$
 $$;
 
 -- Statements: "EXEC [GetValidationPostingCodesWithGroupAndTAcct]" -> for each group and each transaction account its
--- client uses, the client's lockbox (validation) posting code and its LockboxCode.
+-- client uses, the client's lockbox (validation) posting code and its LockboxCode; where the group's own lockbox
+-- settings (frmGroupLockboxSettings: that account, or -1 for all) name a code, that one, with SetAtGroup 1.
+DROP FUNCTION IF EXISTS GetValidationPostingCodesWithGroupAndTAcctByGroup(integer);
+DROP FUNCTION IF EXISTS GetValidationPostingCodesWithGroupAndTAcct();
 CREATE OR REPLACE FUNCTION GetValidationPostingCodesWithGroupAndTAcct()
-RETURNS TABLE (GroupID integer, ClientID integer, TAcctID integer, PostingCodeID integer, PostingCode varchar, LockboxCode varchar)
+RETURNS TABLE (GroupID integer, ClientID integer, TAcctID integer, PostingCodeID integer, PostingCode varchar, LockboxCode varchar, SetAtGroup integer)
 LANGUAGE sql AS $$
-  SELECT g.GroupID, g.ClientID, l.TAcctID, pc.PostingCodeID, pc.PostingCode, pc.LockboxCode
+  SELECT g.GroupID, g.ClientID, l.TAcctID, COALESCE(gs.PostingCodeID, pc.PostingCodeID), COALESCE(gs.PostingCode, pc.PostingCode),
+         COALESCE(gs.LockboxCode, pc.LockboxCode), CASE WHEN gs.PostingCodeID IS NULL THEN 0 ELSE 1 END
   FROM Groups g
   JOIN LinkClientToTransactionAccount l ON l.ClientID = g.ClientID AND NOT COALESCE(l.IsDeleted, false)
-  JOIN LATERAL (SELECT p.* FROM PostingCodes p WHERE p.ClientID = g.ClientID AND p.LockBoxFlag AND NOT COALESCE(p.IsDeleted, false)
+  LEFT JOIN LATERAL (SELECT p.* FROM PostingCodes p WHERE p.ClientID = g.ClientID AND p.LockBoxFlag AND NOT COALESCE(p.IsDeleted, false)
                 ORDER BY p.PostingCodeID LIMIT 1) pc ON true
-  WHERE NOT COALESCE(g.IsDeleted, false)
+  LEFT JOIN LATERAL (SELECT p.PostingCodeID, p.PostingCode, p.LockboxCode FROM GroupLockboxSettings s JOIN PostingCodes p ON p.PostingCodeID = s.PostingCodeID
+                WHERE s.GroupID = g.GroupID AND s.TAcctID IN (l.TAcctID, -1) AND NOT s.IsDeleted
+                ORDER BY (s.TAcctID = l.TAcctID) DESC, s.LinkID DESC LIMIT 1) gs ON true
+  WHERE NOT COALESCE(g.IsDeleted, false) AND (pc.PostingCodeID IS NOT NULL OR gs.PostingCodeID IS NOT NULL)
   ORDER BY g.GroupID, l.TAcctID;
 $$;
 
 -- frmTransactionAccount (coupons): "EXEC [GetValidationPostingCodesWithGroupAndTAcctByGroup] groupID" -> the group's rows of the above.
 CREATE OR REPLACE FUNCTION GetValidationPostingCodesWithGroupAndTAcctByGroup(p_GroupID integer)
-RETURNS TABLE (GroupID integer, ClientID integer, TAcctID integer, PostingCodeID integer, PostingCode varchar, LockboxCode varchar)
+RETURNS TABLE (GroupID integer, ClientID integer, TAcctID integer, PostingCodeID integer, PostingCode varchar, LockboxCode varchar, SetAtGroup integer)
 LANGUAGE sql AS $$
   SELECT * FROM GetValidationPostingCodesWithGroupAndTAcct() v WHERE v.GroupID = p_GroupID;
 $$;
