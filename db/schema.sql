@@ -1337,6 +1337,9 @@ BEGIN
   IF EXISTS (SELECT 1 FROM information_schema.columns WHERE table_schema = current_schema() AND table_name = 'achpaymentplans' AND column_name = 'paymentplanid') THEN
     DROP TABLE ACHPaymentPlans CASCADE;
   END IF;
+  IF EXISTS (SELECT 1 FROM information_schema.columns WHERE table_schema = current_schema() AND table_name = 'linktaccttopaymentplan' AND column_name = 'achpaymentplanid') THEN
+    DROP TABLE LinkTAcctToPaymentPlan, LinkPostingCodeToPaymentPlan CASCADE;
+  END IF;
 END $$;
 
 -- A custom field's value on a record (RefType an ObjectTypes value: 1 client, 3 unit, 13 unit
@@ -3553,12 +3556,12 @@ CREATE TABLE IF NOT EXISTS PaymentACHBatchItems (
 
 -- Posting codes and transaction accounts an ACH payment plan pays (ACHFileGeneration).
 CREATE TABLE IF NOT EXISTS LinkPostingCodeToPaymentPlan (
-  ACHPaymentPlanID integer,
+  PaymentPlanID integer,
   PostingCodeID integer
 );
 
 CREATE TABLE IF NOT EXISTS LinkTAcctToPaymentPlan (
-  ACHPaymentPlanID integer,
+  PaymentPlanID integer,
   TAcctID integer
 );
 
