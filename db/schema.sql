@@ -5444,7 +5444,8 @@ CREATE TABLE IF NOT EXISTS NoteCategories (
   CategoryID serial PRIMARY KEY,
   NoteType integer NOT NULL DEFAULT 0,
   CategoryName varchar(100),
-  IsDeleted boolean NOT NULL DEFAULT false
+  IsDeleted boolean NOT NULL DEFAULT false,
+  CreatedBy integer
 );
 
 -- The new AP process (060 APData): approval processes, their stages, the associations that use them,

@@ -191,7 +191,7 @@ Partial Public Class ClientCouponOutput
                                 Dim totalCouponCount2 As Integer = 0
                                 If cbr2.CalcType = ClientBillingRecord.CalculationTypes.PerSF Then sfAmount2 = GeneratePerSFAmount(cbr2, indexedBillingRecords)
                                 If cbr2.CalcType = ClientBillingRecord.CalculationTypes.FlatPerUnit Then totalCouponCount2 = couponTotals(xNullFunctions.iNull(cbr.BillingRecordID, 0, True))
-                                For Each vpcRow3 As DataRow In (From row In indexedBillingRecords(xNullFunctions.iNull(cbr2.BillingRecordID, 1, True)) Where row("Used") Is DBNull.Value Order By row!AccountNumber) 'for each qualifying tenant
+                                For Each vpcRow3 As DataRow In (From row In indexedBillingRecords(xNullFunctions.iNull(cbr2.BillingRecordID, 1, True)) Where row("Used") Is DBNull.Value AndAlso row("AccountNumber") = vpcRow("AccountNumber") Order By row!AccountNumber) 'for each qualifying tenant
                                     If cbr2.CalcType = ClientBillingRecord.CalculationTypes.FlatAmount Then
                                         mailOut2 = cbr2.Amount
                                     ElseIf cbr2.CalcType = ClientBillingRecord.CalculationTypes.FlatPerUnit Then
@@ -208,7 +208,7 @@ Partial Public Class ClientCouponOutput
                                     ' Their amount is then printed only on this merged coupon.
                                     vpcRow3!Used = "X"
 
-                                    ' Each still-unused row of a linked record adds its amount to
+                                    ' Each still-unused row of a linked record for the same account adds its amount to
                                     ' this coupon's total.
                                     mailOut += mailOut2
                                 Next
