@@ -462,13 +462,13 @@ LANGUAGE sql AS $$
 $$;
 
 -- 070 ARAutomation: open payments (Amount: what is left to apply, negative) of a homeowner account,
--- a client, or one payment.
+-- a client, or one payment; PaymentCreditGLAccountID: the payment's credit account (the account an application debits).
 CREATE OR REPLACE FUNCTION payments_open_payments(p_clientid integer, p_unitaccountid integer, p_artransactionid integer)
 RETURNS TABLE (ARTransactionID integer, ClientID integer, UnitAccountID integer, TAcctID integer, PostingCodeID integer, CostCenterID integer,
                GLTransactionID integer, PostingDate timestamp, Amount numeric(19,4), PaymentCreditGLAccountID integer, ARBasis integer, LastApplicationReversal timestamp)
 LANGUAGE sql AS $$
   SELECT o.ARTransactionID, o.ClientID, o.UnitAccountID, o.TAcctID, o.PostingCodeID, o.CostCenterID, o.GLTransactionID, o.PostingDate, o.OpenAmount,
-         o.DebitGLAccountID, o.ARBasis, o.LastApplicationReversal
+         o.CreditGLAccountID, o.ARBasis, o.LastApplicationReversal
   FROM payments_open_items() o
   WHERE o.Amount < 0 AND o.OpenAmount < 0
     AND (p_clientid IS NULL OR o.ClientID = p_clientid) AND (p_unitaccountid IS NULL OR o.UnitAccountID = p_unitaccountid)
