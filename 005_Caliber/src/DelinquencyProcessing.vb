@@ -149,7 +149,12 @@ Partial Public Class DelinquencyProcessing
                                                                  reqData.IncludedTAccts = arIncludedTransAccounts
                                                                  reqData.IncludePriorOwners = bIncludePriorowners
 
-                                                                 ProcessClient(reqData)
+                                                                 'Run the auto application of payments (each client its own ARAutomation: clients may run in parallel)
+                                                                 If RunAutoApplicationOfPayments AndAlso Not New BelteLin.ARAutomation(SharedObjects.Globals.gUsr).RunAutoApplicationOfPaymentsBatched(clAccntID, SharedObjects.Globals.CCSettings.GetLastClosingDate(clAccntID, Enums.ClosingTypes.Receivable), 0, SharedObjects.Globals.CCSettings.AppliedPaymentSortType(clAccntID), False, Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.CCSettings.GetAppliedPaymentRunThroughToday(clAccntID), reqData.ErrMsg) Then
+                                                                     reqData.Success = False
+                                                                 Else
+                                                                     ProcessClient(reqData)
+                                                                 End If
 
                                                                  ' The result is stored even when the client failed.
                                                                  ' Each client writes only its own key in the
