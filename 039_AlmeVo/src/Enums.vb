@@ -1366,13 +1366,13 @@ Public Class Enums
     CouponBookHalf = 20
     LargeWithStub = 21
     Letter = 22
-        ' Names the 005 (Caliber) files use.
-        A4 = 23
+        ' Names the 005 (Caliber) files use: the coupon layout form's sizes 8.5 x 3.67, 8.5 x 2.75 (with stub) and 6.0625 x 2.75.
+        A4 = Large
         LargeCoupon = Large
         SmallCoupon = Small
         SmallCouponWithStub = SmallWithStub
-        Stub = 24
-        UnitedStates = 25
+        Stub = SmallWithStub
+        UnitedStates = Small
     End Enum
 
 
