@@ -1164,19 +1164,21 @@ END $$;
 
 -- The active plans drafted through a bank: those of the accounts whose group's (else the
 -- association's) ACH bank account is at that bank. PaymentPlanType 0 recurring, 1 one time. Name: the draft's (its
--- bank account's) name, PPName: the plan's (frmClientAndUnitAccountSelect shows both).
+-- bank account's) name, PPName: the plan's (frmClientAndUnitAccountSelect shows both); the draft's bank account (AccountNumber,
+-- RoutingNumber, AccountType), the plan's Distribution and its transaction account as LinkedTAcctID (ACHFileGeneration).
 DROP FUNCTION IF EXISTS GetACHUnitPaymentPlansByBank(integer), GetACHUnitPaymentAndPlansByBankByClient(integer, integer),
   GetOneTimeACHUnitPaymentPlansByBank(integer), GetOneTimeACHUnitPaymentPlansByBankByClient(integer, integer), ach_plans(integer, integer, integer);
 CREATE OR REPLACE FUNCTION ach_plans(BankID integer, ClientID integer, PaymentPlanType integer)
 RETURNS TABLE (ACHPaymentPlanID integer, ACHDefinitionID integer, UnitAccountID integer, UnitAccountNumber varchar, ClientID integer, ClientName varchar,
                EIN varchar, ACHDescription varchar, GroupID integer, TAcctID integer, DefaultTransAccountID integer, PostingCodeID integer,
                IsManual boolean, ManualAmount numeric, StartDate timestamp, EndDate timestamp, FromWeb boolean, Hold boolean, ACHCompanyID varchar,
-               LotNumber integer, UnitNumber varchar, UnitAddress1 varchar, Active boolean, Name varchar, PPName varchar)
+               LotNumber integer, UnitNumber varchar, UnitAddress1 varchar, Active boolean, Name varchar, PPName varchar,
+               AccountNumber varchar, RoutingNumber varchar, AccountType integer, Distribution integer, LinkedTAcctID integer)
 LANGUAGE sql STABLE AS $$
   SELECT p.ACHPaymentPlanID, p.ACHDefinitionID, ua.UnitAccountID, ua.AccountNumber, c.ClientID, c.ClientName, c.EIN, c.ACHDescription,
          COALESCE(u.GroupID, ua.GroupID), p.TAcctID, client_default_tacct(c.ClientID), p.PostingCodeID, p.IsManual, p.ManualAmount, p.StartDate, p.EndDate,
          d.IsApiUser, ua.Hold OR ua.AccountingHold, a.ACHCompanyIDString, u.LotNumber, u.UnitNumber, u.Address1, NOT c.InActive,
-         d.Name, p.Name
+         d.Name, p.Name, d.AccountNumber, d.RoutingNumber, d.AccountType, p.Distribution, p.TAcctID
   FROM ACHPaymentPlans p
   JOIN ACHDefinitions d ON d.ACHDefinitionID = p.ACHDefinitionID AND d.IsActive AND NOT d.IsDeleted
   JOIN UnitAccounts ua ON ua.UnitAccountID = p.UnitAccountID AND NOT ua.IsDeleted
@@ -1192,25 +1194,29 @@ CREATE OR REPLACE FUNCTION GetACHUnitPaymentPlansByBank(BankID integer)
 RETURNS TABLE (ACHPaymentPlanID integer, ACHDefinitionID integer, UnitAccountID integer, UnitAccountNumber varchar, ClientID integer, ClientName varchar,
                EIN varchar, ACHDescription varchar, GroupID integer, TAcctID integer, DefaultTransAccountID integer, PostingCodeID integer,
                IsManual boolean, ManualAmount numeric, StartDate timestamp, EndDate timestamp, FromWeb boolean, Hold boolean, ACHCompanyID varchar,
-               LotNumber integer, UnitNumber varchar, UnitAddress1 varchar, Active boolean, Name varchar, PPName varchar)
+               LotNumber integer, UnitNumber varchar, UnitAddress1 varchar, Active boolean, Name varchar, PPName varchar,
+               AccountNumber varchar, RoutingNumber varchar, AccountType integer, Distribution integer, LinkedTAcctID integer)
 LANGUAGE sql STABLE AS $$ SELECT * FROM ach_plans($1, NULL, 0) $$;
 CREATE OR REPLACE FUNCTION GetACHUnitPaymentAndPlansByBankByClient(BankID integer, ClientID integer)
 RETURNS TABLE (ACHPaymentPlanID integer, ACHDefinitionID integer, UnitAccountID integer, UnitAccountNumber varchar, ClientID integer, ClientName varchar,
                EIN varchar, ACHDescription varchar, GroupID integer, TAcctID integer, DefaultTransAccountID integer, PostingCodeID integer,
                IsManual boolean, ManualAmount numeric, StartDate timestamp, EndDate timestamp, FromWeb boolean, Hold boolean, ACHCompanyID varchar,
-               LotNumber integer, UnitNumber varchar, UnitAddress1 varchar, Active boolean, Name varchar, PPName varchar)
+               LotNumber integer, UnitNumber varchar, UnitAddress1 varchar, Active boolean, Name varchar, PPName varchar,
+               AccountNumber varchar, RoutingNumber varchar, AccountType integer, Distribution integer, LinkedTAcctID integer)
 LANGUAGE sql STABLE AS $$ SELECT * FROM ach_plans($1, $2, 0) $$;
 CREATE OR REPLACE FUNCTION GetOneTimeACHUnitPaymentPlansByBank(BankID integer)
 RETURNS TABLE (ACHPaymentPlanID integer, ACHDefinitionID integer, UnitAccountID integer, UnitAccountNumber varchar, ClientID integer, ClientName varchar,
                EIN varchar, ACHDescription varchar, GroupID integer, TAcctID integer, DefaultTransAccountID integer, PostingCodeID integer,
                IsManual boolean, ManualAmount numeric, StartDate timestamp, EndDate timestamp, FromWeb boolean, Hold boolean, ACHCompanyID varchar,
-               LotNumber integer, UnitNumber varchar, UnitAddress1 varchar, Active boolean, Name varchar, PPName varchar)
+               LotNumber integer, UnitNumber varchar, UnitAddress1 varchar, Active boolean, Name varchar, PPName varchar,
+               AccountNumber varchar, RoutingNumber varchar, AccountType integer, Distribution integer, LinkedTAcctID integer)
 LANGUAGE sql STABLE AS $$ SELECT * FROM ach_plans($1, NULL, 1) $$;
 CREATE OR REPLACE FUNCTION GetOneTimeACHUnitPaymentPlansByBankByClient(BankID integer, ClientID integer)
 RETURNS TABLE (ACHPaymentPlanID integer, ACHDefinitionID integer, UnitAccountID integer, UnitAccountNumber varchar, ClientID integer, ClientName varchar,
                EIN varchar, ACHDescription varchar, GroupID integer, TAcctID integer, DefaultTransAccountID integer, PostingCodeID integer,
                IsManual boolean, ManualAmount numeric, StartDate timestamp, EndDate timestamp, FromWeb boolean, Hold boolean, ACHCompanyID varchar,
-               LotNumber integer, UnitNumber varchar, UnitAddress1 varchar, Active boolean, Name varchar, PPName varchar)
+               LotNumber integer, UnitNumber varchar, UnitAddress1 varchar, Active boolean, Name varchar, PPName varchar,
+               AccountNumber varchar, RoutingNumber varchar, AccountType integer, Distribution integer, LinkedTAcctID integer)
 LANGUAGE sql STABLE AS $$ SELECT * FROM ach_plans($1, $2, 1) $$;
 
 -- ===== Transaction account helpers =====

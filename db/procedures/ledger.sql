@@ -1210,17 +1210,20 @@ $$;
 
 -- frmBankManagement (pre-notes and NACHA files), frmMain (ACH runs): "EXEC GetACHClientsPerBank bankID" -> the clients with active
 -- recurring automatic payment plans drafted through the bank, with their EIN, ACH company ID, bank account number and plan count,
--- the client's own activation value (Clients.Active, as Client.Save writes it) and whether the client is a training client.
+-- the client's own activation value (Clients.Active, as Client.Save writes it) and whether the client is a training client,
+-- and the client's default transaction account and AR basis (ACHFileGeneration).
+DROP FUNCTION IF EXISTS GetACHClientsPerBank(integer);
 CREATE OR REPLACE FUNCTION GetACHClientsPerBank(p_BankID integer)
 RETURNS TABLE (ClientID integer, ClientName varchar, EIN varchar, ACHDescription varchar, ACHCompanyID varchar, BankAccountNumber varchar,
-               FromWeb boolean, ACHCount integer, Active text, IsTrainingClient boolean)
+               FromWeb boolean, ACHCount integer, Active text, IsTrainingClient boolean, DefaultTransAccountID integer, ARBasis integer)
 LANGUAGE sql AS $$
   SELECT p.ClientID, p.ClientName, p.EIN, p.ACHDescription, p.ACHCompanyID,
          (SELECT a.BankAccountNumber::varchar FROM Accounts a WHERE a.ClientID = p.ClientID AND a.BankID = p_BankID AND NOT COALESCE(a.IsDeleted, false)
           ORDER BY COALESCE(a.ACHAccount, false) DESC, a.AccountID LIMIT 1),
          COALESCE(p.FromWeb, false), count(*)::integer,
          (SELECT c.Active::text FROM Clients c WHERE c.ClientID = p.ClientID),
-         COALESCE((SELECT c.IsTrainingClient FROM Clients c WHERE c.ClientID = p.ClientID), false)
+         COALESCE((SELECT c.IsTrainingClient FROM Clients c WHERE c.ClientID = p.ClientID), false),
+         client_default_tacct(p.ClientID), (SELECT c.ARBasis FROM Clients c WHERE c.ClientID = p.ClientID)
   FROM ach_plans(p_BankID, NULL, 0) p
   GROUP BY p.ClientID, p.ClientName, p.EIN, p.ACHDescription, p.ACHCompanyID, COALESCE(p.FromWeb, false)
   ORDER BY p.ClientID, COALESCE(p.FromWeb, false);
