@@ -91,4 +91,35 @@ Public Class Issue48ReceivablesTests
         Assert.True(CLng(Scalar("SELECT count(*) FROM AppliedPayments a JOIN ARTransactions t ON t.ARTransactionID = a.ARTransPaymentID WHERE t.UnitAccountID = 1")) > 0)
         Assert.Equal(before, cash())
     End Sub
+    ' Create Coupons (frmRunCoupons -> ClientCouponOutput, the association's Optimal outsourcing coupons): each home's coupon
+    ' carries its own charge of the quarterly assessment (150.00), not the other homes' as well.
+    <Fact>
+    Public Sub CreateCoupons_Outsourcing_EachHomeOwesItsOwnCharge()
+        Dim er As String = ""
+        Dim home As String = IO.Path.Combine(IO.Path.GetTempPath(), "coupon48-" & Guid.NewGuid().ToString("N"))
+        Dim oldHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        IO.Directory.CreateDirectory(home)
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", home)
+        Try
+            Assert.True(New CaliberData.ConnectionSettings With {.ConnectionString = mDB.Data.ConnectionString,
+                                                                 .ConnectionType = AlmeVo.Enums.ConnectionTypes.DirectOnly}.Save(er), er)
+            Dim ds As New DataSet
+            Assert.True(mDB.Data.SelectFill("EXEC [GetCouponEligibleClients] 1", "Clients", ds, er), er)
+            Assert.True(mDB.Data.SelectFill("EXEC [GetCouponEligibleBillingRecords]", "BR", ds, er), er)
+            Dim client As DataRow = ds.Tables("Clients").Select("ClientID = 1").Single()
+            Dim records As New ArrayList(ds.Tables("BR").Select("ClientID = 1").Select(Function(r) New SharedObjects.ClientBillingRecord(r, client, 1)).ToList())
+            Dim path = IO.Path.Combine(home, "coupons.csv")
+            Using sw As New IO.StreamWriter(path)
+                Dim result = New BelteLin.ClientCouponOutput(1, records, mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, False, Today, Today, 3).OutputFile("", home, "", sw, True, Today, False).Result
+                Assert.True(result.Item1, result.Item2)
+            End Using
+            Dim lines = IO.File.ReadAllLines(path).Where(Function(l) l.Contains("WCH-000")).ToArray()
+            Assert.Equal(3, lines.Length)
+            Assert.All(lines, Sub(l) Assert.Contains("150", l))
+            Assert.DoesNotContain(lines, Function(l) l.Contains("450"))
+        Finally
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", oldHome)
+            IO.Directory.Delete(home, True)
+        End Try
+    End Sub
 End Class
