@@ -68,7 +68,7 @@ Partial Public Class DJDataGridView
 
   Private mIsNotAdmin As Boolean
 
-  Private mAlternatingRowDefaultCellStyle As Object
+  Private mAlternatingRowDefaultCellStyle As Object = New DataGridViewCellStyle
 
   Private _SelectionMode As Boolean
 

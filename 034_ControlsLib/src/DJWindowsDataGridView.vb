@@ -4,6 +4,25 @@
 ''' </summary>
 Public Class DJWindowsDataGridView
     Inherits Windows.Forms.DataGridView
+    ' Mono's DataGridView adds its new row without raising RowsAdded, which .NET raises for it, and makes it
+    ' anew when the handle is created: the new row is reported once here, before it is entered, so that the
+    ' forms' RowsAdded handlers fill its cells (the combo lists) as they do on .NET.
+    Private mReportedNewRow As DataGridViewRow
+    Private Sub ReportNewRow()
+        If NewRowIndex >= 0 AndAlso Rows(NewRowIndex) IsNot mReportedNewRow Then OnRowsAdded(New DataGridViewRowsAddedEventArgs(NewRowIndex, 1))
+    End Sub
+    Protected Overrides Sub OnRowsAdded(e As DataGridViewRowsAddedEventArgs)
+        If NewRowIndex >= e.RowIndex AndAlso NewRowIndex < e.RowIndex + e.RowCount Then mReportedNewRow = Rows(NewRowIndex)
+        MyBase.OnRowsAdded(e)
+    End Sub
+    Protected Overrides Sub OnHandleCreated(e As EventArgs)
+        MyBase.OnHandleCreated(e)
+        ReportNewRow()
+    End Sub
+    Protected Overrides Sub OnRowEnter(e As DataGridViewCellEventArgs)
+        ReportNewRow()
+        MyBase.OnRowEnter(e)
+    End Sub
     Private Sub DJWindowsDataGridView_Paint(sender As Object, e As PaintEventArgs) Handles MyClass.Paint
         Dim oSkin As DevExpress.Skins.Skin, oElement As DevExpress.Skins.SkinElement
 
