@@ -23,3 +23,7 @@ if [ -z "${SENDGRID_HOST:-}" ]; then
   run sendgrid.log mono "$here/stubs/SendGrid/bin/Debug/SendGridStandIn.exe" http://localhost:5090/ "$appdata/sendgrid-mail.jsonl"
   echo "export SENDGRID_HOST=http://localhost:5090"
 fi
+
+# The third-party printing provider's SmartConnect service (stubs/SmartConnect): the orders that Create Statements and
+# the print jobs send (app.config BasicHttpBinding_ISmartConnect, localhost:5091), kept in the folder smartconnect-orders.
+run smartconnect.log mono "$here/stubs/SmartConnect/bin/Debug/SmartConnectStandIn.exe" http://localhost:5091/ "$appdata/smartconnect-orders"

@@ -1044,3 +1044,10 @@ WHERE c.ClientCode = 'LPM' AND p.PostingCode = 'MGMT' AND i.Name = 'Monthly mana
 -- Owner account's Web Access page (issue 32, helper h15): a final notice bars the owner's web login, so Tom Baker's
 -- account (WCH-0003, at that stage) shows web login not authorized.
 UPDATE DelinquencyStages SET DoNotAllowWebLogin = true WHERE StageCode = 'FIN';
+-- Ledger jobs (issue 43, helper h43): the cash type stands for bank accounts (IsBankLink: New Account's Bank Information),
+-- and Willow Creek HOA has a second account at the bank of its operating cash, 1020 Money Market at First Community Bank,
+-- made as the chart of accounts' New Account saves one (SaveAccount), so a bank transfer from 1000 has a destination.
+UPDATE AccountTypes SET IsBankLink = true WHERE AccountType = 'Asset';
+SELECT SaveAccount(0, c.ClientID, '1020', 'Money Market', 1, 0, 10, 0, NULL, b.BankID, '4400110003', 0, 1, false, false, false, false, false,
+                   false, false, NULL, false, false, false, NULL, false, 0, 1)
+FROM Clients c, Banks b WHERE c.ClientCode = 'WCH' AND b.Name = 'First Community Bank';

@@ -347,7 +347,8 @@ $$;
 -- ===== GL accounts =====
 
 -- An account with its type and category names, its bank's check settings and its balance (all
--- time, and since the start of the client's fiscal year): the row Account's constructor reads.
+-- time, and since the start of the client's fiscal year): the row Account's constructor reads
+-- (GetAccount reads the ACH company ID as ACHCompanyID).
 DROP VIEW IF EXISTS AccountDetail CASCADE;
 CREATE VIEW AccountDetail AS
   SELECT a.*,
@@ -361,7 +362,8 @@ CREATE VIEW AccountDetail AS
                      AND g.PostingDate >= make_date(CASE WHEN extract(month FROM LOCALTIMESTAMP) >= coalesce(nullif(c.FYStartMonth, 0), 1)
                                                          THEN extract(year FROM LOCALTIMESTAMP)::int ELSE extract(year FROM LOCALTIMESTAMP)::int - 1 END,
                                                     coalesce(nullif(c.FYStartMonth, 0), 1), 1)), 0) AS FYBalance,
-         (a.AccountNumber || ' - ' || coalesce(a.AccountName, ''))::varchar AS DisplayName
+         (a.AccountNumber || ' - ' || coalesce(a.AccountName, ''))::varchar AS DisplayName,
+         a.ACHCompanyIDString AS ACHCompanyID
   FROM Accounts a LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID;
 
 -- CommonFunctions.GetAccount: "LoadAccount" (@in_AccountID) -> the account.
