@@ -195,5 +195,7 @@ Partial Class frmGLViewer
         col.Name = name
         col.HeaderText = header
         col.SortMode = DataGridViewColumnSortMode.NotSortable
+        ' LoadTransactions sizes the amount columns to their widest text plus 4 (4 where a column has no text).
+        col.MinimumWidth = 2
     End Sub
 End Class
