@@ -1048,6 +1048,8 @@ UPDATE DelinquencyStages SET DoNotAllowWebLogin = true WHERE StageCode = 'FIN';
 -- and Willow Creek HOA has a second account at the bank of its operating cash, 1020 Money Market at First Community Bank,
 -- made as the chart of accounts' New Account saves one (SaveAccount), so a bank transfer from 1000 has a destination.
 UPDATE AccountTypes SET IsBankLink = true WHERE AccountType = 'Asset';
-SELECT SaveAccount(0, c.ClientID, '1020', 'Money Market', 1, 0, 10, 0, NULL, b.BankID, '4400110003', 0, 1, false, false, false, false, false,
-                   false, false, NULL, false, false, false, NULL, false, 0, 1)
-FROM Clients c, Banks b WHERE c.ClientCode = 'WCH' AND b.Name = 'First Community Bank';
+DO $$ BEGIN
+  PERFORM SaveAccount(0, c.ClientID, '1020', 'Money Market', 1, 0, 10, 0, NULL, b.BankID, '4400110003', 0, 1, false, false, false, false, false,
+                      false, false, NULL, false, false, false, NULL, false, 0, 1)
+  FROM Clients c, Banks b WHERE c.ClientCode = 'WCH' AND b.Name = 'First Community Bank';
+END $$;

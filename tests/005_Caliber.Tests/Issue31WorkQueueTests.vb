@@ -136,7 +136,7 @@ Public Class Issue31WorkQueueTests
                         Dim types As Object = Member(f, "cboAccountTypes")
                         Dim items = CType(types.Items, IEnumerable).Cast(Of Common_Objects.ListItem)().ToList()
                         Assert.Equal({"", "Asset", "Liability", "Equity", "Income", "Expense"}, items.Select(Function(i) i.Text).ToArray())
-                        Assert.False(CType(items(1).Tag, AccountType).IsBankLink)
+                        Assert.True(CType(items(1).Tag, AccountType).IsBankLink)
                     End Using
                 End Sub)
     End Sub
