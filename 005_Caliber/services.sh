@@ -52,3 +52,7 @@ fi
 # The task agent (stubs/TaskAgent): the Advanced Automation jobs and AR > Import Lockbox File's list, at the address the
 # task agent partner's BaseUrl names (the sample book: http://localhost:5093/taskagent); the jobs are kept in taskagent-jobs.json.
 run taskagent.log mono "$here/stubs/TaskAgent/bin/Debug/TaskAgentStandIn.exe" http://localhost:5093/taskagent/ "$appdata/taskagent-jobs.json"
+
+# The third-party printing provider's SmartConnect service (stubs/SmartConnect): the orders that Create Statements and
+# the print jobs send (app.config BasicHttpBinding_ISmartConnect, localhost:5091), kept in the folder smartconnect-orders.
+run smartconnect.log mono "$here/stubs/SmartConnect/bin/Debug/SmartConnectStandIn.exe" http://localhost:5091/ "$appdata/smartconnect-orders"
