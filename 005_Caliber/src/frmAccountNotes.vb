@@ -335,7 +335,7 @@ Public Class frmAccountNotes
             If MsgBox("Are you sure you want to delete this note?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Confirm Delete") = MsgBoxResult.Yes Then
                 nNote.State = AlmeVo.Enums.ObjectStates.Deleted
                 nNote.Delete(sError)
-                dgNotes.Rows.Remove(dgRow)
+                dgNotes.RemoveRow(dgRow)
                 dgNotes.ClearSelection()
             End If
         End If

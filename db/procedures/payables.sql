@@ -1855,10 +1855,16 @@ LANGUAGE sql STABLE AS $$
 $$;
 
 -- frmAccountNotes, LeaseProfile, 056: "EXEC LoadCombinedNotes <UnitAccountID>, <UnitID>, <filter>" -> the notes of the
--- account (RefType 13) and of its home (RefType 3).
-CREATE OR REPLACE FUNCTION LoadCombinedNotes(UnitAccountID integer, UnitID integer, Filter integer) RETURNS SETOF Notes
+-- account (RefType 13) and of its home (RefType 3), with their author's and category's names.
+DROP FUNCTION IF EXISTS LoadCombinedNotes(integer, integer, integer);
+CREATE OR REPLACE FUNCTION LoadCombinedNotes(UnitAccountID integer, UnitID integer, Filter integer)
+RETURNS TABLE (NoteID integer, RefType integer, RefID integer, Type integer, Note text, NoteDate timestamp,
+  InternalViewOnly boolean, BoardMembersOK boolean, AlertID integer, TaskID integer, CategoryID integer,
+  AuthorID integer, ModifiedByName varchar, Recurring boolean, IsDeleted boolean, Author text, Category varchar)
 LANGUAGE sql STABLE AS $$
-  SELECT n.* FROM Notes n WHERE NOT n.IsDeleted AND ((n.RefType = 13 AND n.RefID = $1) OR (n.RefType = 3 AND n.RefID = $2)) ORDER BY n.NoteID DESC
+  SELECT n.*, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')), c.CategoryName::varchar
+  FROM Notes n LEFT JOIN Employees e ON e.EmployeeID = n.AuthorID LEFT JOIN NoteCategories c ON c.CategoryID = n.CategoryID
+  WHERE NOT n.IsDeleted AND ((n.RefType = 13 AND n.RefID = $1) OR (n.RefType = 3 AND n.RefID = $2)) ORDER BY n.NoteID DESC
 $$;
 
 -- 025, frmRequestNewBankAccount: "[SaveBankAccountRequest]" @AccountID, @AccountNumber, @Status, @UserID -> NewID;
