@@ -115,8 +115,9 @@ Partial Public Class frmDXPlatMap
                     ' source. Graphics.FromImage also fails on indexed-format bitmaps, which this
                     ' copy avoids.
                     platBMP = New Bitmap(CType(Globals.gCore.CurrentGroup.PlatImage.Clone(), Bitmap))
-                    ' The copy takes screen DPI, so the source resolution is set back on it.
-                    platBMP.SetResolution(Globals.gCore.CurrentGroup.PlatImage.HorizontalResolution, Globals.gCore.CurrentGroup.PlatImage.VerticalResolution)
+                    ' The copy takes screen DPI, so the source resolution is set back on it (a source
+                    ' saved with none, 0 dpi as Mono writes a JPEG, leaves the copy's own).
+                    If Globals.gCore.CurrentGroup.PlatImage.HorizontalResolution > 0 Then platBMP.SetResolution(Globals.gCore.CurrentGroup.PlatImage.HorizontalResolution, Globals.gCore.CurrentGroup.PlatImage.VerticalResolution)
                     Dim g As Graphics = Graphics.FromImage(platBMP)
 
                     ' Drawing errors are ignored so the plat still shows, just without overlays.
