@@ -286,12 +286,13 @@ Public Class BMDatePicker
     End Sub
 
     ''' <summary>
-    ''' Enabling with an empty or earlier date sets today. This goes through EditValue, so a shown
-    ''' tick box becomes ticked.
+    ''' Enabling with an empty or earlier date sets today. This goes through EditValue, which ticks a
+    ''' shown tick box; a shown tick box that is unticked is left so (Mono disables and enables the
+    ''' form around every message box over it).
     ''' </summary>
     Private Sub BMDatePicker_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.EnabledChanged
         ' set null date to today if control is enabled and is null
-        If Enabled AndAlso CDate(EditValue) <= CDate(Properties.NullDate) Then EditValue = Date.Today
+        If Enabled AndAlso Not (mShowButton AndAlso Not mChecked) AndAlso CDate(EditValue) <= CDate(Properties.NullDate) Then EditValue = Date.Today
 
 
     End Sub
