@@ -2678,11 +2678,12 @@ LANGUAGE sql STABLE AS $$
 $$;
 
 -- MaintenanceProblem, frmRecurringWorkOrders: "EXEC GetNextWorkOrderNumberByGroupID <GroupID>, <Year>" -> the next work order number
--- of the group in that year (scalar).
-CREATE OR REPLACE FUNCTION GetNextWorkOrderNumberByGroupID(p_GroupID integer, p_Year integer) RETURNS TABLE (NextNumber integer)
+-- of the group in that year (scalar), in the form GetNextWorkOrderNumber gives frmProblem (client code, group code, year, sequence).
+DROP FUNCTION IF EXISTS GetNextWorkOrderNumberByGroupID(integer, integer);
+CREATE OR REPLACE FUNCTION GetNextWorkOrderNumberByGroupID(p_GroupID integer, p_Year integer) RETURNS TABLE (WorkOrderNumber varchar)
 LANGUAGE sql STABLE AS $$
-  SELECT coalesce(max(CASE WHEN m.WorkOrderNumber::text ~ '^[0-9]+$' THEN m.WorkOrderNumber::text::integer END), 0) + 1 FROM MaintenanceProblems m
-  WHERE m.GroupID = $1 AND extract(year FROM coalesce(m.ProblemDate, LOCALTIMESTAMP)) = $2
+  SELECT n.WorkOrderNumber FROM Groups g JOIN Clients c ON c.ClientID = g.ClientID,
+         GetNextWorkOrderNumber(c.ClientCode, g.GroupCode, c.ClientID, $2) n WHERE g.GroupID = $1
 $$;
 
 -- The e-mail senders: "EXEC GetEmailSMTPHost" -> the company's SMTP host setting (scalar).
