@@ -1044,3 +1044,18 @@ WHERE c.ClientCode = 'LPM' AND p.PostingCode = 'MGMT' AND i.Name = 'Monthly mana
 -- Owner account's Web Access page (issue 32, helper h15): a final notice bars the owner's web login, so Tom Baker's
 -- account (WCH-0003, at that stage) shows web login not authorized.
 UPDATE DelinquencyStages SET DoNotAllowWebLogin = true WHERE StageCode = 'FIN';
+-- Letters of the work queues (issue 44, points 5 and 8, helper h42): the sample letter templates hold their documents, the
+-- RTF as the Templates editor saves it (FileName the template's name); the courtesy letter stages send the fence violation
+-- notice, and the architectural review's committee steps (Send Template) the architectural review letter.
+UPDATE Templates SET FileName = Name || '.rtf', DocBLOB = convert_to(CASE Name
+  WHEN 'Fence Violation Notice' THEN '{\rtf1\ansi\deff0{\fonttbl{\f0 Arial;}}\f0\fs22 Dear [OwnerName],\par\par On [ViolationDate] our inspection of [UnitAddress] found a fence that does not meet the association''s rules. Please correct it within 14 days.\par }'
+  ELSE '{\rtf1\ansi\deff0{\fonttbl{\f0 Arial;}}\f0\fs22 Dear [OwnerName],\par\par The account [AccountNumber] of [UnitAddress] is past due. Please pay the balance to avoid late fees.\par }' END, 'UTF8')
+WHERE Name IN ('Fence Violation Notice', 'Late Payment Reminder') AND DocBLOB IS NULL;
+INSERT INTO Templates (Name, Type, IsRTF, Usage, InMailMatrix, CreatedBy, FileName, DocBLOB)
+SELECT 'Architectural Review Letter', 0, true, 16, false, 1, 'Architectural Review Letter.rtf',
+  convert_to('{\rtf1\ansi\deff0{\fonttbl{\f0 Arial;}}\f0\fs22 Dear [OwnerName],\par\par The architectural committee has received your request for [UnitAddress] and will review it.\par }', 'UTF8')
+WHERE NOT EXISTS (SELECT 1 FROM Templates t WHERE t.Name = 'Architectural Review Letter');
+UPDATE NotificationStages s SET TemplateID = t.TemplateID FROM NotificationProcesses p, Templates t
+WHERE p.ProcessID = s.ProcessID AND p.ProcessName = 'Courtesy letters' AND t.Name = 'Fence Violation Notice';
+UPDATE ArcSteps a SET SendLetter = true, TemplateID = t.TemplateID FROM ArchitecturalStages s, Templates t
+WHERE s.ID = a.StageID AND s.StageCode = 'REV' AND a.StepType = 0 AND t.Name = 'Architectural Review Letter';

@@ -3224,6 +3224,7 @@ CREATE TABLE IF NOT EXISTS CaliberWebProviderFields (
 CREATE TABLE IF NOT EXISTS ClientDetails (
   ClientID integer PRIMARY KEY,
   ClientLogo bytea,
+  Portal_HideUnprintedViolations boolean NOT NULL DEFAULT false,
   IsDeleted boolean NOT NULL DEFAULT false
 );
 

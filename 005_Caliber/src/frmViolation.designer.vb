@@ -48,12 +48,12 @@ Partial Class frmViolation
 
     Private bReadOnly As Boolean
 
-    Private pjItems As List(Of Common_Objects.PrintLetterJobItem)
+    Private pjItems As New List(Of Common_Objects.PrintLetterJobItem)
     Private bPrintPrepSuccess As Boolean
 
     Private mbDisposing As Boolean
 
-    Private ReadOnly _logger As Serilog.ILogger
+    Private ReadOnly _logger As Serilog.ILogger = LoggingService.LogService.GetLogger(GetType(frmViolation), Nothing)
 
     Private mNotesChanged As Boolean
     Private mClickedSave As Boolean

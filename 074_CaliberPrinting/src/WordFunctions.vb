@@ -227,7 +227,8 @@ Module WordFunctions
     End Function
 
     Public Sub BringWordToFront()
-        If wordProcesses.Count > 0 Then
+        ' A Word whose window was not found (WordProcess leaves its Process Nothing) is left where it is.
+        If wordProcesses.Count > 0 AndAlso wordProcesses(0).Process IsNot Nothing Then
             ' Uses the first tracked process, which after CreateWordApplication is the instance
             ' just started.
             BringWindowToTop(CType(wordProcesses(0).Process.MainWindowHandle, Integer))

@@ -392,8 +392,9 @@ Public Class NotificationProcess
         Violation
         Delinquency
         Architectural
-        ' Names the 005 (Caliber) files use.
-        GeneralProcess = 3
+        ' Names the 005 (Caliber) files use: an association's general (compliance) process is one of
+        ' the violation letter processes that Master Notification Processes keeps.
+        GeneralProcess = Violation
         ' The names the notification and knowledge base forms (005) use.
         Violations = Violation
         Compliance = Violation

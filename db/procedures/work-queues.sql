@@ -1788,6 +1788,10 @@ BEGIN
     VALUES (p_ArchitecturalID, p_Action, p_ActionDate, p_ActionType, p_StageID, p_TemplateID, p_DocID, p_FeeID, p_RequiredItemID,
       coalesce(p_IsDeleted, false), p_UserID) RETURNING ArchitecturalActionID INTO NewID;
   END IF;
+  -- An "Advanced to" action (StageAdvanced, 8) moves the request to the stage it names.
+  IF p_ActionType = 8 AND coalesce(p_StageID, 0) > 0 THEN
+    UPDATE ArchitecturalItems SET StageID = p_StageID WHERE ArchitecturalID = p_ArchitecturalID;
+  END IF;
 END $$;
 
 -- ArchitecturalItem.LoadActions: "EXEC LoadArchitecturalActions <ArchitecturalID>" -> what was done on the request, with the
