@@ -1046,7 +1046,8 @@ WHERE c.ClientCode = 'LPM' AND p.PostingCode = 'MGMT' AND i.Name = 'Monthly mana
 UPDATE DelinquencyStages SET DoNotAllowWebLogin = true WHERE StageCode = 'FIN';
 -- Letters of the work queues (issue 44, points 5 and 8, helper h42): the sample letter templates hold their documents, the
 -- RTF as the Templates editor saves it (FileName the template's name); the courtesy letter stages send the fence violation
--- notice, and the architectural review's committee steps (Send Template) the architectural review letter.
+-- notice (with no fine: 0.00, as Master Notification Processes saves it), and the architectural review's committee steps
+-- (Send Template) the architectural review letter.
 UPDATE Templates SET FileName = Name || '.rtf', DocBLOB = convert_to(CASE Name
   WHEN 'Fence Violation Notice' THEN '{\rtf1\ansi\deff0{\fonttbl{\f0 Arial;}}\f0\fs22 Dear [OwnerName],\par\par On [ViolationDate] our inspection of [UnitAddress] found a fence that does not meet the association''s rules. Please correct it within 14 days.\par }'
   ELSE '{\rtf1\ansi\deff0{\fonttbl{\f0 Arial;}}\f0\fs22 Dear [OwnerName],\par\par The account [AccountNumber] of [UnitAddress] is past due. Please pay the balance to avoid late fees.\par }' END, 'UTF8')
@@ -1055,7 +1056,7 @@ INSERT INTO Templates (Name, Type, IsRTF, Usage, InMailMatrix, CreatedBy, FileNa
 SELECT 'Architectural Review Letter', 0, true, 16, false, 1, 'Architectural Review Letter.rtf',
   convert_to('{\rtf1\ansi\deff0{\fonttbl{\f0 Arial;}}\f0\fs22 Dear [OwnerName],\par\par The architectural committee has received your request for [UnitAddress] and will review it.\par }', 'UTF8')
 WHERE NOT EXISTS (SELECT 1 FROM Templates t WHERE t.Name = 'Architectural Review Letter');
-UPDATE NotificationStages s SET TemplateID = t.TemplateID FROM NotificationProcesses p, Templates t
+UPDATE NotificationStages s SET TemplateID = t.TemplateID, FineAmount = '0.00' FROM NotificationProcesses p, Templates t
 WHERE p.ProcessID = s.ProcessID AND p.ProcessName = 'Courtesy letters' AND t.Name = 'Fence Violation Notice';
 UPDATE ArcSteps a SET SendLetter = true, TemplateID = t.TemplateID FROM ArchitecturalStages s, Templates t
 WHERE s.ID = a.StageID AND s.StageCode = 'REV' AND a.StepType = 0 AND t.Name = 'Architectural Review Letter';
