@@ -148,7 +148,7 @@ Public Class Issue31ShellTests
                         f.Show()
                         Dim tree = CType(Member(f, "tvMain"), DevExpress.XtraTreeList.TreeList)
                         Dim usages = tree.Nodes(0).Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().ToList()
-                        Assert.Equal({"Violation Letters", "Delinquency Letters", "Miscellaneous Letters"}, usages.Select(Function(n) CStr(n.GetValue(0))).ToArray())
+                        Assert.Equal({"Violation Letters", "Delinquency Letters", "Miscellaneous Letters", "Architectural Letters"}, usages.Select(Function(n) CStr(n.GetValue(0))).ToArray())
                         Invoke(f, "tvMain_NodeExpandedChanging", tree, New DevExpress.XtraTreeList.BeforeExpandEventArgs(usages(2)))
                         Assert.Equal({"Late Payment Reminder", "Welcome Letter"}, usages(2).Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().Select(Function(n) CStr(n.GetValue(0))).ToArray())
                     End Using

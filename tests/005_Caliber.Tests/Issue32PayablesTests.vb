@@ -147,7 +147,7 @@ Public Class Issue32PayablesTests
                         AddHandler answerer.Tick, Sub() Answer()
                         f.Show()
                         Dim c = combo(f)
-                        Assert.Equal({"None", "1000 - Operating Cash", "1010 - Reserve Cash"}, c.Items.Cast(Of SharedObjects.ComboObj)().Select(Function(o) o.ToString()).ToArray())
+                        Assert.Equal({"None", "1000 - Operating Cash", "1010 - Reserve Cash", "1020 - Money Market"}, c.Items.Cast(Of SharedObjects.ComboObj)().Select(Function(o) o.ToString()).ToArray())
                         c.SelectedIndex = 2
                         GetType(Caliber.frmAPPaymentAccounts).GetMethod("btnSave_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
                     End Using

@@ -21,6 +21,9 @@ Public Class StandInServices
         Dim out As String = Run("start")
         Dim server = out.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).First(Function(l) l.StartsWith("export CUPS_SERVER="))
         Environment.SetEnvironmentVariable("CUPS_SERVER", server.Substring(server.IndexOf("="c) + 1))
+        ' The services stop with the test run: Mono keeps the printers it has found, so a queue gone before then would
+        ' leave the later tests' print dialogs a printer that no longer answers.
+        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() Run("stop")
     End Sub
 
     Public ReadOnly Property Printed As String()
@@ -81,8 +84,6 @@ Public Class StandInServices
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Run("stop")
-        Environment.SetEnvironmentVariable("CUPS_SERVER", Nothing)
     End Sub
 End Class
 
