@@ -203,21 +203,16 @@ Public Class Issue30EnumJobTests
                 End Sub)
     End Sub
 
-    ' Manage Vendors: a vendor loads to the end, its payment types listed, and an edit enables Save
-    ' (ucVendorInfo.LoadThisVendor).
+    ' Manage Vendors opened on a vendor, as the vendor list's Open does (frmDXMain with its vendor ID): the window's
+    ' own load finds the vendor and shows it, and an edit enables Save.
     <Fact>
     Public Sub ManageVendors_LoadsAVendor_AndAnEditEnablesSave()
+        Dim id = CInt(mDB.Read("SELECT VendorID FROM Vendors WHERE CompanyName = ?", "Greenway Landscaping").Rows(0)(0))
         Sta.Run(Sub()
                     SharedObjects.Globals.MgmtCoAllowedAPAccounts = 2 + 128
-                    Using f As New Form(), uc As New AP___Vendor_Management.ucVendorInfo()
-                        f.Controls.Add(uc)
+                    Using f As New AP___Vendor_Management.frmDXMain(id, SharedObjects.Globals.gUsr, False)
                         f.Show()
-                        uc.LoadForm()
-                        ' The vendor as the vendor list (frmDXMain.LoadVendors) makes it.
-                        Dim ds As New DataSet, er As String = ""
-                        Assert.True(mDB.Data.SelectFill("EXEC [LoadVendors]", "V", ds, er), er)
-                        Dim row As DataRow = ds.Tables("V").Select("CompanyName = 'Greenway Landscaping'")(0)
-                        uc.LoadThisVendor(New APClasses.Vendor(row, mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1))
+                        Dim uc = Field(Of AP___Vendor_Management.ucVendorInfo)(f, "uVend")
                         Assert.Equal("555-0400", Field(Of Control)(uc, "txtPhone").Text)
                         Field(Of Control)(uc, "txtPhone").Text = "555-0401"
                         Assert.True(Field(Of Control)(uc, "btnSave").Enabled)
