@@ -20,49 +20,74 @@ Public Class Issue32PayablesTests
         Caliber.Globals.gCore.LoadStubs()
     End Sub
 
-    Private Function Fill(sql As String) As DataTable
-        Dim ds As New DataSet, er As String = ""
-        Assert.True(mDB.Data.SelectFill(sql, "T", ds, er), er)
-        Return ds.Tables("T")
-    End Function
-
     ' A dialog the job opens is answered as a user does: the date picker and the print dialog with
     ' their defaults, each message with OK.
-    Private Shared Sub Answer()
+    Private Shared Sub Answer(Optional messages As List(Of String) = Nothing)
         For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToArray()
             If TypeOf f Is SharedObjects.frmSelectDate Then
                 CType(f.GetType().GetField("_btnSave", Any).GetValue(f), Button).PerformClick()
             Else
                 Dim ok = f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Visible AndAlso (b.Text = "OK" OrElse b.Text = "&OK"))
+                If ok IsNot Nothing AndAlso messages IsNot Nothing Then messages.Add(CStr(f.GetType().GetField("msgbox_text", Any)?.GetValue(f)))
                 If ok IsNot Nothing Then ok.PerformClick()
             End If
         Next
     End Sub
 
-    ' Pay invoices (frmInvoiceViewer, Pay Selected Invoices): the viewer's ready-to-pay list (GL-1002
-    ' and BSE-2002) gives records with their bank account; the paid BSE-1990 is refused, the ready
-    ' one passes; Make Payments saves a check for each, applied to its invoice.
+    ' Pay invoices (the Invoice Viewer on the portfolio's home, filter Ready to Pay): the viewer lists the two ready
+    ' invoices (GL-1002 and BSE-2002); ticked and paid (Pay Selected Invoices, then Make Payments in Pending Invoice
+    ' Payments) each gets its check. A second viewer, loaded before they were paid, refuses them: it says each is no
+    ' longer valid to pay and opens no payments window.
     <Fact>
     Public Sub InvoiceViewer_PaysTheReadyInvoicesByCheck_AndRefusesAPaidOne()
-        Dim rows = Fill("EXEC LoadReadyToPayInvoicesByUser2 0, 0, 9, '1/1/1900', 0,'0000000',1")
-        Assert.Equal({"BSE-2002|10|9", "GL-1002|1|9"}, rows.Rows.Cast(Of DataRow)().Select(Function(r) r("InvoiceNumber") & "|" & r("BankAccountID") & "|" & r("Status")).ToArray())
-        Dim records As New ArrayList(rows.Rows.Cast(Of DataRow)().Select(Function(r) New Common_Objects.InvoiceViewerRecord(r, Nothing)).ToArray())
+        Dim listed As String() = Nothing, refused As New List(Of String), er As String = ""
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(0, AlmeVo.Enums.UserTypes.Employee, "manager", "Welcome1")
+        Assert.True(mDB.Data.Login(er), er)
         Sta.Run(Sub()
-                    Dim viewer As New Caliber.frmInvoiceViewer()
-                    Dim valid = Function(number As String) As Boolean
-                                    Dim row As New ControlsLib.DJDataGridViewRow With {.Tag = Fill("SELECT InvoiceID, InvoiceNumber FROM Invoices WHERE InvoiceNumber = '" & number & "'").Rows(0)}
-                                    Return CBool(GetType(Caliber.frmInvoiceViewer).GetMethod("IsValidated", Any).Invoke(viewer, {row}))
-                                End Function
-                    Assert.False(valid("BSE-1990"))
-                    Assert.True(valid("GL-1002"))
-                    Using f As New Caliber.frmInvoicePayments(records), answerer As New Timer With {.Interval = 300, .Enabled = True}
-                        AddHandler answerer.Tick, Sub() Answer()
-                        f.Show()
-                        GetType(Caliber.frmInvoicePayments).GetMethod("btnMakePayments_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
+                    Caliber.Globals.gUserSettingsPath = IO.Path.GetTempPath()
+                    Caliber.Globals.fMain = New Caliber.frmMain()
+                    Using tv As New Caliber.frmDXMainTreeView(), host As New Form(), answerer As New Timer With {.Interval = 300, .Enabled = True},
+                          viewer As New Caliber.frmInvoiceViewer(), stale As New Caliber.frmInvoiceViewer()
+                        Dim payOpened As Boolean = False
+                        AddHandler answerer.Tick, Sub()
+                                                      Array.ForEach(Application.OpenForms.OfType(Of Common_Objects.frmStatus)().Where(Function(d) d.Visible).ToArray(), Sub(d) d.Close())
+                                                      For Each f In Application.OpenForms.OfType(Of Caliber.frmInvoicePayments)().Where(Function(d) d.Visible).ToArray()
+                                                          If payOpened Then f.Close() : Continue For
+                                                          payOpened = True
+                                                          f.BeginInvoke(New Action(AddressOf f.btnMakePayments.PerformClick)) ' after this tick, so the next ones answer its dialogs
+                                                      Next
+                                                      Answer(refused)
+                                                  End Sub
+                        tv.uAdmin = New Caliber.ucAdmin() With {.fTV = tv}
+                        host.Controls.Add(tv.uAdmin)
+                        host.Show()
+                        GetType(Caliber.frmMain).GetProperty("mAdmin", Any).SetValue(Caliber.Globals.fMain, tv.uAdmin)
+                        tv.LoadControl()
+                        Dim ready = Function(v As Caliber.frmInvoiceViewer) As List(Of DataGridViewRow)
+                                        host.Controls.Add(v)
+                                        v.bbcboFilters.EditValue = "Ready to Pay"
+                                        v.bbRefresh.PerformClick()
+                                        Return v.dgMain.AllRows
+                                    End Function
+                        Dim rows = ready(viewer)
+                        listed = rows.Select(Function(r) CStr(CType(r.Tag, DataRow)("InvoiceNumber"))).OrderBy(Function(n) n).ToArray()
+                        Dim staleRows = ready(stale)
+                        For Each v In {viewer, stale}
+                            For Each r In v.dgMain.AllRows
+                                If Not CBool(v.dgMain.GetCellValue(r, v.colCheck.Index)) Then v.dgMain.SetCellValue(r, v.colCheck.Index, True)
+                            Next
+                        Next
+                        viewer.bbPayInvoices.PerformClick()
+                        Assert.True(payOpened)
+                        payOpened = False
+                        stale.bbPayInvoices.PerformClick()
+                        Assert.False(payOpened)
                     End Using
                 End Sub)
-        Dim paid = Fill("SELECT i.InvoiceNumber, p.Amount, p.CheckNumber FROM AppliedPaymentsAP a JOIN Invoices i ON i.InvoiceID = a.InvoiceID " &
-                        "JOIN Payments p ON p.PaymentID = a.PaymentID WHERE i.InvoiceNumber IN ('GL-1002', 'BSE-2002') ORDER BY 1")
+        Assert.Equal({"BSE-2002", "GL-1002"}, listed)
+        Assert.Equal(2, refused.Where(Function(m) m IsNot Nothing AndAlso m.Contains("is no longer valid to pay")).Count())
+        Dim paid = mDB.Read("SELECT i.InvoiceNumber, p.Amount, p.CheckNumber FROM AppliedPaymentsAP a JOIN Invoices i ON i.InvoiceID = a.InvoiceID " &
+                            "JOIN Payments p ON p.PaymentID = a.PaymentID WHERE i.InvoiceNumber IN (?, ?) ORDER BY 1", "GL-1002", "BSE-2002")
         Assert.Equal({"BSE-2002|145|2002", "GL-1002|300|1001"}, paid.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & "|" & CDec(r(1)).ToString("0") & "|" & r(2)).ToArray())
     End Sub
     ' Vendors (Vendor.LoadVendorNotes, LoadMailingMatrix): a note saved by its class is read back by the vendor
