@@ -49,6 +49,7 @@ Public Class Issue32LockboxTests
                         item.PerformClick()
                     End Using
                 End Sub)
+        IO.File.Delete(file)
         Assert.Contains(shown, Function(m) m.StartsWith("The operation has completed successfully." & vbCrLf & "A total of 2 transactions were recorded."))
         Dim posted = mDB.Read("SELECT UnitAccountID, Amount FROM ARTransactions WHERE Description = ? ORDER BY UnitAccountID", "Lockbox test")
         Assert.Equal({"2:-50", "3:-175"}, posted.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString() & ":" & CDec(r(1)).ToString("0")).ToArray())
