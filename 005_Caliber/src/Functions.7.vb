@@ -158,10 +158,9 @@ Partial Module Functions
         Try
             Dim officeApplication As Word.Application
 
-            Dim t As Type = Marshal.GetTypeFromCLSID(New Guid("000209FF-0000-0000-C000-000000000046"))
             ' Any failure here returns Nothing, and the tracked processes have already been ended
             ' by then.
-            officeApplication = Activator.CreateInstance(t)
+            officeApplication = New Word.Application()
             Dim wordProcess As WordProcess = New WordProcess(officeApplication)
             wordProcesses.Add(wordProcess)
 

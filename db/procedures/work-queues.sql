@@ -1960,10 +1960,10 @@ LANGUAGE sql STABLE AS $$
   WHERE NOT d.IsDeleted ORDER BY d.Description, d.ID
 $$;
 
--- A template as Template's constructor reads it (FileExists: a file is named).
+-- A template as Template's constructor reads it (FileExists: its document is stored).
 DROP VIEW IF EXISTS TemplateRow CASCADE;
 CREATE VIEW TemplateRow AS
-  SELECT t.*, coalesce(t.FileName, '') <> '' AS FileExists
+  SELECT t.*, t.DocBLOB IS NOT NULL AS FileExists
   FROM Templates t;
 
 -- frmTemplatesCE, 062 frmStage: "EXEC LoadTemplate <TemplateID>" -> the template.

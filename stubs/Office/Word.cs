@@ -88,6 +88,9 @@ namespace Microsoft.Office.Interop.Word
         public Bookmarks Bookmarks { get; } = new Bookmarks();
         public void SaveAs2(object FileName, object FileFormat = null)
         {
+            // A document made empty is saved as RTF the way Word writes one: an RTF holding the text typed into it.
+            if (content.Length == 0 && FileFormat is WdSaveFormat f && f == WdSaveFormat.wdFormatRTF)
+                using (var rtb = new System.Windows.Forms.RichTextBox { Text = Text.ToString() }) content = System.Text.Encoding.Default.GetBytes(rtb.Rtf);
             File.WriteAllBytes((string)FileName, content);
             FullName = (string)FileName;
         }
