@@ -3023,7 +3023,7 @@ LANGUAGE sql STABLE AS $$
   ORDER BY 3, r.LotNumber, r.UnitNumber
 $$;
 
--- EscrowDocsReport: "EXEC GetEDReportData <StartDate>, <EndDate>, '<ClientIDs, comma separated>'" -> the escrow documents sent in the
+-- EscrowDocsReport: "EXEC GetEDReportData <StartDate>, <EndDate>, '<(1 = 1) or (c.ClientID = n OR c.ClientID = m ...)>'" -> the escrow documents sent in the
 -- period for those clients' accounts.
 CREATE OR REPLACE FUNCTION GetEDReportData(p_StartDate timestamp, p_EndDate timestamp, p_ClientIDs varchar)
 RETURNS TABLE (ClientName varchar, TransactionDate timestamp, UnitAddress varchar, Owner varchar, Template varchar, DeliveryMethod varchar,
@@ -3034,7 +3034,7 @@ LANGUAGE sql STABLE AS $$
   FROM EscrowDocsTransactions e JOIN UnitAccounts ua ON ua.UnitAccountID = e.UnitAccountID JOIN Clients c ON c.ClientID = ua.ClientID
     LEFT JOIN rpt_homeowner_rows r ON r.UnitAccountID = e.UnitAccountID LEFT JOIN Templates t ON t.TemplateID = e.TemplateID
   WHERE e.DateCreated BETWEEN $1 AND $2
-    AND (coalesce($3, '') = '' OR ua.ClientID::text = ANY (string_to_array(replace($3, ' ', ''), ',')))
+    AND (coalesce($3, '') NOT ILIKE '%c.ClientID%' OR ua.ClientID::text IN (SELECT m[1] FROM regexp_matches($3, 'c\.ClientID\s*=\s*(\d+)', 'gi') m))
   ORDER BY c.ClientName, e.DateCreated
 $$;
 
