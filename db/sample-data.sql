@@ -623,8 +623,8 @@ INSERT INTO ArcStepActions (ArcItemID, StepType, StepText, ActionDate, ModifiedB
 SELECT a.ArchitecturalID, 0, 'Application received', '2026-02-02', 1 FROM ArchitecturalItems a
 WHERE a.ClientID = 1 AND a.UnitID = 1 AND a.ProcessStartDate = '2026-02-02' AND NOT EXISTS (SELECT 1 FROM ArcStepActions s WHERE s.ArcItemID = a.ArchitecturalID);
 
-INSERT INTO ClientContacts (ClientID, Name, NameOption, City, State, SendLetters, AuthorizedSigner)
-SELECT 1, 'Linda Park', 0, 'Springfield', 'OR', true, true WHERE NOT EXISTS (SELECT 1 FROM ClientContacts WHERE ClientID = 1 AND Name = 'Linda Park');
+INSERT INTO ClientContacts (ClientID, RefType, Name, NameOption, City, State, SendLetters, AuthorizedSigner)
+SELECT 1, 3, 'Linda Park', 0, 'Springfield', 'OR', true, true WHERE NOT EXISTS (SELECT 1 FROM ClientContacts WHERE ClientID = 1 AND Name = 'Linda Park');
 INSERT INTO Emails (RefType, RefID, NameOption, Email, EmailType, IsPrimary, IsSecondary)
 SELECT 25, cc.ClientContactID, 0, 'linda.park@example.com', 0, true, false FROM ClientContacts cc
 WHERE cc.ClientID = 1 AND cc.Name = 'Linda Park' AND NOT EXISTS (SELECT 1 FROM Emails e WHERE e.RefType = 25 AND e.RefID = cc.ClientContactID);

@@ -581,7 +581,7 @@ namespace CommonClasses
             {
                 // The list is cleared before the query, so a failed load leaves no addresses.
                 EmailAddresses.Clear();
-                if (d.SelectFill("EXEC LoadEmails " + (int)ObjectTypes.Contact + ", " + ClientContactID.ToString(), "E", ref ds, ref eMsg))
+                if (d.SelectFill("EXEC LoadEmails " + (int)ObjectTypes.ClientContact + ", " + ClientContactID.ToString(), "E", ref ds, ref eMsg))
                 {
                     foreach (DataRow dr in ds.Tables["E"].Rows)
                     {
@@ -718,7 +718,7 @@ namespace CommonClasses
                     foreach (EmailAddress e in EmailAddresses)
                     {
                         e.RefID = ClientContactID;
-                        e.RefType = ObjectTypes.Contact;
+                        e.RefType = ObjectTypes.ClientContact;
 
                         switch (e.State)
                         {
