@@ -5427,13 +5427,13 @@ CREATE TABLE IF NOT EXISTS APLog (
   Description text,
   LogDate timestamp DEFAULT LOCALTIMESTAMP
 );
--- Check images of a payment's pages (CreatePaymentImage, GetCheckImages).
+-- Check images of a payment's pages (CreatePaymentImage, GetCheckImages): ImageType 0 the check, 1 the stub.
 CREATE TABLE IF NOT EXISTS PaymentImages (
   PaymentImageID serial PRIMARY KEY,
   PaymentID integer NOT NULL DEFAULT 0,
   PageNumber integer NOT NULL DEFAULT 0,
-  IsVoid boolean NOT NULL DEFAULT false,
-  Image bytea,
+  ImageType integer NOT NULL DEFAULT 0,
+  ImageBLOB bytea,
   DateCreated timestamp DEFAULT LOCALTIMESTAMP
 );
 -- Note categories of a note type (LoadNoteCategories, SaveNoteCategory).

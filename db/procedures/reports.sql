@@ -1446,12 +1446,13 @@ RETURNS SETOF Documents LANGUAGE sql STABLE AS $$
   ORDER BY d.ItemID, d.DisplayOrder, d.DocumentID;
 $$;
 
+DROP FUNCTION IF EXISTS RPT_CheckRegisterPaymentImages(integer, timestamp, timestamp, integer);
 CREATE OR REPLACE FUNCTION RPT_CheckRegisterPaymentImages(p_clientid integer, p_start timestamp, p_end timestamp, p_accountid integer DEFAULT 0)
-RETURNS TABLE (PaymentImageID integer, PaymentID integer, InvoiceID integer, PageNumber integer, Image bytea, IsVoid boolean, DateCreated timestamp)
+RETURNS TABLE (PaymentImageID integer, PaymentID integer, InvoiceID integer, PageNumber integer, ImageBLOB bytea, ImageType integer, DateCreated timestamp)
 LANGUAGE sql STABLE AS $$
-  SELECT DISTINCT ON (pi.PaymentImageID, l.InvoiceID) pi.PaymentImageID, pi.PaymentID, l.InvoiceID, pi.PageNumber, pi.Image, pi.IsVoid, pi.DateCreated
+  SELECT DISTINCT ON (pi.PaymentImageID, l.InvoiceID) pi.PaymentImageID, pi.PaymentID, l.InvoiceID, pi.PageNumber, pi.ImageBLOB, pi.ImageType, pi.DateCreated
   FROM PaymentImages pi JOIN rep_check_lines(p_clientid, p_accountid, p_start, p_end) l ON l.PaymentID = pi.PaymentID
-  WHERE l.InvoiceID IS NOT NULL AND NOT COALESCE(pi.IsVoid, false)
+  WHERE l.InvoiceID IS NOT NULL AND pi.ImageType = 0
   ORDER BY pi.PaymentImageID, l.InvoiceID;
 $$;
 
