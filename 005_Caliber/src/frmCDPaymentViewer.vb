@@ -102,10 +102,9 @@ Public Class frmCDPaymentViewer
         ' reapplied to the new rows before the status form closes.
         chkShowVoids_CheckedChanged(Me, System.EventArgs.Empty)
 
-        ' Closing fStat ends the ShowDialog in LoadPaymentsThreaded, which then saves the
-        ' settings.
+        ' Closing fStat ends the ShowDialog in LoadPaymentsThreaded, which then disposes it and
+        ' saves the settings (disposed here, inside its own modal loop, the dialog never returns under Mono).
         fStat.Close()
-        fStat.Dispose()
         fStat = Nothing
 
         Application.DoEvents()
@@ -127,7 +126,9 @@ Public Class frmCDPaymentViewer
 
 
         fStat = New Common_Objects.frmStatus("Loading Payment Data...", True, False, False)
-        fStat.ShowDialog()
+        Dim status As Common_Objects.frmStatus = fStat
+        status.ShowDialog()
+        status.Dispose()
 
         SaveFormSettings()
     End Sub

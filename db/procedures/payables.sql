@@ -644,16 +644,21 @@ LANGUAGE sql STABLE AS $$
   WHERE lower(v.CompanyName) = lower($1) AND NOT v.IsDeleted ORDER BY v.VendorID
 $$;
 
--- frmInvoiceEntry, frmVendorCredit: "EXEC LoadVendorsForClientShort <ClientID>" -> the vendors the
--- association may use (assigned ones first).
-CREATE OR REPLACE FUNCTION LoadVendorsForClientShort(ClientID integer) RETURNS TABLE (VendorID integer, CompanyName varchar, VendorCode varchar,
+-- frmInvoiceEntry, frmVendorCredit: "EXEC LoadVendorsForClientShort <ClientID>[, 'true']" -> the vendors the
+-- association may use (assigned ones first), inactive ones too (the callers list them only for the invoice or credit
+-- that names them), with VendorName, Address1 and PaymentTypesTerms ("<types accepted>:<terms>"); the entry form's
+-- second argument ('true') asks for the columns both callers get.
+DROP FUNCTION IF EXISTS LoadVendorsForClientShort(integer);
+CREATE OR REPLACE FUNCTION LoadVendorsForClientShort(ClientID integer, Extended text DEFAULT 'false') RETURNS TABLE (VendorID integer, CompanyName varchar, VendorCode varchar,
   CheckDisplayName varchar, AcctTermsID integer, PaymentTypesAccepted integer, CombinePayments boolean, Requires1099 boolean,
-  InsuranceExempt boolean, Assigned boolean, DoNotAllow boolean, AccountNumber varchar)
+  InsuranceExempt boolean, Assigned boolean, DoNotAllow boolean, AccountNumber varchar, VendorName varchar, IsActive boolean, Address1 varchar,
+  PaymentTypesTerms text, ACHActive boolean)
 LANGUAGE sql STABLE AS $$
   SELECT v.VendorID, v.CompanyName, v.VendorCode, v.CheckDisplayName, v.AcctTermsID, v.PaymentTypesAccepted, v.CombinePayments, v.Requires1099,
-    v.InsuranceExempt, va.VendorID IS NOT NULL, coalesce(va.DoNotAllow, false), va.AccountNumber
+    v.InsuranceExempt, va.VendorID IS NOT NULL, coalesce(va.DoNotAllow, false), va.AccountNumber, v.CompanyName, v.IsActive, v.Address1,
+    coalesce(v.PaymentTypesAccepted, 0) || ':' || coalesce(v.AcctTermsID, 0), v.ACHActive
   FROM Vendors v LEFT JOIN VendorAssignments va ON va.VendorID = v.VendorID AND va.RefType = 1 AND va.RefID = $1
-  WHERE NOT v.IsDeleted AND v.IsActive AND NOT coalesce(va.DoNotAllow, false)
+  WHERE NOT v.IsDeleted AND NOT coalesce(va.DoNotAllow, false)
   ORDER BY va.VendorID IS NULL, v.CompanyName
 $$;
 
@@ -987,18 +992,20 @@ $$;
 
 -- frmRecurringInvoices, frmMemorizedInvoices: "EXEC LoadAllRecurringInvoices '<criteria>'": the caller hands
 -- the filter as SQL text (" AND (i.ClientID = 1 OR ...)", categories, last used, schedule), which runs
--- against the recurring invoices i; T-SQL's ISNULL and dbo. in it are read as PostgreSQL's.
-CREATE OR REPLACE FUNCTION LoadAllRecurringInvoices(Criteria text) RETURNS TABLE (InvoiceID integer, ClientID integer, ClientName varchar,
-  IsRentalClient boolean, PayeeType integer, PayeeID integer, PayeeTypeName text, Payee varchar, RecurringDescription varchar, CategoryID integer,
-  Category varchar, InvoiceTotal numeric, InvoiceDate timestamp, SchFrequency integer, SchStartDate timestamp, SchEndType integer, SchEndDate timestamp)
+-- against the recurring invoices i; T-SQL's ISNULL and dbo. in it are read as PostgreSQL's. Each row is the invoice
+-- as Invoice(dr) reads it (APInvoiceRow), then the grid's columns.
+DROP FUNCTION IF EXISTS LoadAllRecurringInvoices(text);
+CREATE OR REPLACE VIEW APRecurringInvoiceRow AS SELECT r.*, false AS IsRentalClient, ''::text AS PayeeTypeName, ''::varchar AS Payee,
+  0 AS CategoryID, ''::varchar AS Category, 0::numeric AS InvoiceTotal FROM ap_invoicerows(NULL) r WHERE false;
+CREATE OR REPLACE FUNCTION LoadAllRecurringInvoices(Criteria text) RETURNS SETOF APRecurringInvoiceRow
 LANGUAGE plpgsql STABLE AS $$
 BEGIN
   RETURN QUERY EXECUTE
-    'SELECT i.InvoiceID, i.ClientID, c.ClientName, false, i.PayeeType, i.PayeeID,
+    'SELECT r.*, false,
        CASE i.PayeeType WHEN 14 THEN ''Vendor'' WHEN 402 THEN ''Other Payee'' WHEN 13 THEN ''Homeowner'' ELSE ''Employee'' END,
-       ap_payeename(i.PayeeType, i.PayeeID), i.RecurringDescription, i.RecInvCategoryID, rc.Category, i.Amount, i.InvoiceDate,
-       i.SchFrequency, i.SchStartDate, i.SchEndType, i.SchEndDate
-     FROM Invoices i LEFT JOIN Clients c ON c.ClientID = i.ClientID LEFT JOIN RecurringInvoiceCategories rc ON rc.CategoryID = i.RecInvCategoryID
+       ap_payeename(i.PayeeType, i.PayeeID), i.RecInvCategoryID, rc.Category, i.Amount
+     FROM Invoices i JOIN ap_invoicerows(NULL) r ON r.InvoiceID = i.InvoiceID LEFT JOIN Clients c ON c.ClientID = i.ClientID
+     LEFT JOIN RecurringInvoiceCategories rc ON rc.CategoryID = i.RecInvCategoryID
      WHERE i.Recurring AND NOT i.IsDeleted AND NOT i.Voided '
     || replace(replace(coalesce($1, ''), 'ISNULL(', 'coalesce('), 'dbo.', '')
     || ' ORDER BY c.ClientName, i.RecurringDescription';
@@ -1165,9 +1172,15 @@ CREATE OR REPLACE FUNCTION LoadClientPaymentAccounts(ClientID integer) RETURNS T
 LANGUAGE sql STABLE AS $$ SELECT * FROM ap_glaccounts($1, 3) $$;
 
 -- frmInvoiceEntry: "EXEC [LoadInvoicePaymentGLAccountsAI] <ClientID>, 1" -> the bank accounts an invoice is paid from.
+-- AccountDisplayName, the bank's UseAdvancedIntegration and the account's Inactive as the form reads them.
+DROP FUNCTION IF EXISTS LoadInvoicePaymentGLAccountsAI(integer, integer);
 CREATE OR REPLACE FUNCTION LoadInvoicePaymentGLAccountsAI(ClientID integer, Active integer) RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar,
-  AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer)
-LANGUAGE sql STABLE AS $$ SELECT * FROM ap_glaccounts($1, 3) $$;
+  AccountName varchar, AccountDisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer,
+  UseAdvancedIntegration integer, Inactive boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT g.*, coalesce(b.UseAdvancedIntegration, 0), a.Inactive FROM ap_glaccounts($1, 3) g JOIN Accounts a ON a.AccountID = g.AccountID
+  LEFT JOIN Banks b ON b.BankID = g.BankID
+$$;
 
 -- frmAPPaymentAccounts: "[LoadAllPaymentGLAccounts]" (no arguments) -> every association's bank accounts.
 DROP FUNCTION IF EXISTS LoadAllPaymentGLAccounts(integer);
@@ -1255,9 +1268,10 @@ LANGUAGE sql STABLE AS $$
   FROM ClientContacts cc WHERE cc.ClientID = $1 AND coalesce(cc.AuthorizedSigner, false) AND NOT cc.IsDeleted ORDER BY cc.Name) c
 $$;
 
--- Check printing: "EXEC CreatePaymentImage <void 0|1>, <PaymentID>, <page>" records the printed page.
-CREATE OR REPLACE FUNCTION CreatePaymentImage(IsVoid integer, PaymentID integer, PageNumber integer) RETURNS TABLE (PaymentImageID integer)
-LANGUAGE sql AS $$ INSERT INTO PaymentImages (PaymentID, PageNumber, IsVoid) VALUES ($2, $3, coalesce($1, 0) <> 0) RETURNING PaymentImageID $$;
+-- Check printing: "EXEC CreatePaymentImage <0 check|1 stub>, <PaymentID>, <page>" records the printed page.
+DROP FUNCTION IF EXISTS CreatePaymentImage(integer, integer, integer);
+CREATE OR REPLACE FUNCTION CreatePaymentImage(ImageType integer, PaymentID integer, PageNumber integer) RETURNS TABLE (PaymentImageID integer)
+LANGUAGE sql AS $$ INSERT INTO PaymentImages (PaymentID, PageNumber, ImageType) VALUES ($2, $3, coalesce($1, 0)) RETURNING PaymentImageID $$;
 
 -- Payment viewer, frmViewPayment, 060: "EXEC GetCheckImages <PaymentID>" -> the payment's page images.
 CREATE OR REPLACE FUNCTION GetCheckImages(PaymentID integer) RETURNS SETOF PaymentImages
@@ -1435,30 +1449,49 @@ CREATE VIEW APCDAccountRow AS
 CREATE OR REPLACE FUNCTION LoadCDChartOfAccounts() RETURNS SETOF APCDAccountRow
 LANGUAGE sql STABLE AS $$ SELECT a.* FROM APCDAccountRow a WHERE a.ClientID = -1 AND NOT a.IsDeleted ORDER BY a.AccountNumber $$;
 
--- frmCentralDisbursing: the associations' payments made by central disbursing (PaymentType -3) waiting for it: not printed, not
--- voided, their invoices not yet linked to a disbursing payment (SaveCDPaymentLink keeps the invoice as OriginalPaymentID).
+-- frmCentralDisbursing: the associations' payments made by central disbursing (PaymentType -3) waiting to be transferred: not
+-- printed, not voided, in no transfer yet (a CDInvoiceItems row of PhantomInvoice.PostAndSave keeps the payment as PaymentID).
 CREATE OR REPLACE FUNCTION cd_pendingpayments() RETURNS SETOF APPaymentRow
 LANGUAGE sql STABLE AS $$
   SELECT * FROM ap_paymentrows(NULL, NULL) p WHERE p.PaymentType = -3 AND p.ClientID > 0 AND NOT p.Printed AND NOT p.Voided
-    AND NOT EXISTS (SELECT 1 FROM CDPaymentLinks l JOIN LinkInvoiceToPayment k ON k.InvoiceID = l.OriginalPaymentID AND NOT k.IsDeleted
-                    WHERE k.PaymentID = p.PaymentID AND NOT l.IsDeleted)
+    AND NOT EXISTS (SELECT 1 FROM CDInvoiceItems ci JOIN CDInvoices c ON c.ID = ci.CDInvoiceID WHERE ci.PaymentID = p.PaymentID AND NOT ci.IsDeleted AND NOT c.IsDeleted)
 $$;
-CREATE OR REPLACE FUNCTION LoadPendingCDTransactions() RETURNS SETOF APPaymentRow
-LANGUAGE sql STABLE AS $$ SELECT * FROM cd_pendingpayments() p ORDER BY p.PaymentDate, p.PaymentID $$;
-CREATE OR REPLACE FUNCTION LoadPendingCDPayments() RETURNS SETOF APPaymentRow
-LANGUAGE sql STABLE AS $$ SELECT * FROM cd_pendingpayments() p ORDER BY p.PayeeName, p.PaymentID $$;
+-- The pending transfers (OpenItems of frmCDTransferPreview): each payment with its payee's CombinePayments, by client and payee.
+DROP FUNCTION IF EXISTS LoadPendingCDTransactions();
+DROP FUNCTION IF EXISTS LoadPendingCDTransactionDetails();
+DROP VIEW IF EXISTS APCDTransferRow;
+CREATE VIEW APCDTransferRow AS SELECT p.*, false AS CombinePayments FROM ap_paymentrows(NULL, NULL) p WHERE false;
+CREATE OR REPLACE FUNCTION LoadPendingCDTransactions() RETURNS SETOF APCDTransferRow
+LANGUAGE sql STABLE AS $$
+  SELECT p.*, coalesce(v.CombinePayments, false) FROM cd_pendingpayments() p LEFT JOIN Vendors v ON p.PayeeType = 14 AND v.VendorID = p.PayeeID
+  ORDER BY p.ClientID, p.PayeeID, p.PayeeType, p.PaymentDate, p.PaymentID
+$$;
+-- The transfers made and not yet paid by a disbursing check (CDInvoices; frmCDPayments, frmPostedTransfers): CDInvoiceID, payee, amount,
+-- the account PostAndSave credited and its ledger transaction.
+DROP FUNCTION IF EXISTS LoadPendingCDPayments();
+CREATE OR REPLACE FUNCTION LoadPendingCDPayments() RETURNS TABLE (CDInvoiceID integer, PayeeName varchar, PayeeID integer, PayeeType integer,
+  Amount numeric, AccountID integer, GLTransactionID integer, TransferDate timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ID, ap_payeename(c.PayeeType, c.PayeeID), c.PayeeID, c.PayeeType, c.Amount, c.PaymentGLAccountID, c.GLTransactionID, c.TransferDate
+  FROM CDInvoices c WHERE NOT c.IsDeleted AND NOT coalesce(c.Paid, false) ORDER BY 2, c.ID
+$$;
 
--- frmCentralDisbursing: what each waiting payment pays (its applied lines).
+-- frmCentralDisbursing: what each waiting payment pays (its applied lines), with the payment's client, payee and date.
 CREATE OR REPLACE FUNCTION LoadPendingCDTransactionDetails() RETURNS TABLE (ID integer, PaymentID integer, InvoiceID integer, InvoiceNumber varchar,
   LineItemID integer, AccountID integer, AccountName text, CostCenterID integer, CostCenterName varchar, Description varchar, Amount numeric, Applied numeric,
-  Balance numeric, VendorCode varchar)
+  Balance numeric, VendorCode varchar, ClientID integer, PayeeID integer, PayeeType integer, CombinePayments boolean, PaymentDate timestamp)
 LANGUAGE sql STABLE AS $$
-  SELECT d.* FROM cd_pendingpayments() p, LATERAL LoadPaymentDetails(p.PaymentID) d
+  SELECT d.*, p.ClientID, p.PayeeID, p.PayeeType, p.CombinePayments, p.PaymentDate FROM LoadPendingCDTransactions() p, LATERAL LoadPaymentDetails(p.PaymentID) d
 $$;
-CREATE OR REPLACE FUNCTION LoadPendingCDPaymentDetails() RETURNS TABLE (ID integer, PaymentID integer, InvoiceID integer, InvoiceNumber varchar,
-  LineItemID integer, AccountID integer, AccountName text, CostCenterID integer, CostCenterName varchar, Description varchar, Amount numeric, Applied numeric,
-  Balance numeric, VendorCode varchar)
-LANGUAGE sql STABLE AS $$ SELECT * FROM LoadPendingCDTransactionDetails() $$;
+-- The payments each transfer holds (CDInvoiceItems), as the disbursing check pays them: the check debits the account the transfer credited.
+DROP FUNCTION IF EXISTS LoadPendingCDPaymentDetails();
+CREATE OR REPLACE FUNCTION LoadPendingCDPaymentDetails() RETURNS TABLE (CDInvoiceID integer, PaymentID integer, Amount numeric, ClientID integer,
+  ClientName varchar, ClientCode varchar, InvoiceNumber varchar, ExpenseGLAccountID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT ci.CDInvoiceID, ci.PaymentID, ci.Amount, ci.ClientID, cl.ClientName, cl.ClientCode, ci.InvoiceNumber, c.PaymentGLAccountID
+  FROM CDInvoiceItems ci JOIN CDInvoices c ON c.ID = ci.CDInvoiceID LEFT JOIN Clients cl ON cl.ClientID = ci.ClientID
+  WHERE NOT ci.IsDeleted AND NOT c.IsDeleted AND NOT coalesce(c.Paid, false) ORDER BY ci.CDInvoiceID, ci.ID
+$$;
 
 -- frmCDPaymentViewer: "EXEC [LoadAllCDPaymentsAP] <all dates>, <start>, <end>, <UserID>" -> the payments in the range.
 CREATE OR REPLACE FUNCTION LoadAllCDPaymentsAP(AllDates integer, StartDate timestamp, EndDate timestamp, UserID integer) RETURNS SETOF APPaymentRow
@@ -1477,14 +1510,14 @@ BEGIN
   RETURN QUERY SELECT id_;
 END $$;
 
--- frmCentralDisbursing: "[UpdateCDInvoice]" @CDInvoiceID, @UserID: the disbursing invoice is paid (ready to pay, posted).
+-- frmCentralDisbursing: "[UpdateCDInvoice]" @CDInvoiceID, @UserID: the transfer (CDInvoices) is paid by its disbursing check.
 CREATE OR REPLACE FUNCTION UpdateCDInvoice(CDInvoiceID integer, UserID integer) RETURNS void
-LANGUAGE sql AS $$ UPDATE Invoices SET ReadyToPay = true, ReadyToPayDate = coalesce(ReadyToPayDate, LOCALTIMESTAMP), ModifiedBy = $2, LastModified = LOCALTIMESTAMP WHERE InvoiceID = $1 $$;
+LANGUAGE sql AS $$ UPDATE CDInvoices SET Paid = true WHERE ID = $1 $$;
 
 -- frmCentralDisbursing: "[RollBackCDInvoice]" @CDInvoiceID, @UserID: a disbursing invoice that failed is voided with its links.
 CREATE OR REPLACE FUNCTION RollBackCDInvoice(CDInvoiceID integer, UserID integer) RETURNS void
 LANGUAGE sql AS $$
-  UPDATE Invoices SET Voided = true, VoidDate = LOCALTIMESTAMP, ModifiedBy = $2, LastModified = LOCALTIMESTAMP WHERE InvoiceID = $1;
+  UPDATE CDInvoices SET IsDeleted = true WHERE ID = $1;
   UPDATE CDPaymentLinks SET IsDeleted = true WHERE CDInvoiceID = $1;
 $$;
 
