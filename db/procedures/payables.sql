@@ -1493,10 +1493,12 @@ LANGUAGE sql STABLE AS $$
   WHERE NOT ci.IsDeleted AND NOT c.IsDeleted AND NOT coalesce(c.Paid, false) ORDER BY ci.CDInvoiceID, ci.ID
 $$;
 
--- frmCDPaymentViewer: "EXEC [LoadAllCDPaymentsAP] <all dates>, <start>, <end>, <UserID>" -> the payments in the range.
+-- frmCDPaymentViewer: "EXEC [LoadAllCDPaymentsAP] <all dates>, <start>, <end>, <UserID>" -> the disbursing checks (the management
+-- company's payments, ClientID -1) in the range.
 CREATE OR REPLACE FUNCTION LoadAllCDPaymentsAP(AllDates integer, StartDate timestamp, EndDate timestamp, UserID integer) RETURNS SETOF APPaymentRow
 LANGUAGE sql STABLE AS $$
-  SELECT * FROM ap_paymentrows(NULL, NULL) p WHERE coalesce($1, 0) <> 0 OR p.PaymentDate BETWEEN $2 AND $3 ORDER BY p.PaymentDate DESC, p.PaymentID DESC
+  SELECT * FROM ap_paymentrows(NULL, NULL) p WHERE p.ClientID = -1 AND (coalesce($1, 0) <> 0 OR p.PaymentDate BETWEEN $2 AND $3)
+  ORDER BY p.PaymentDate DESC, p.PaymentID DESC
 $$;
 
 -- frmCentralDisbursing, 060: "[SaveCDPaymentLink]" @ID, @CDPaymentID, @OriginalPaymentID, @IsDeleted, @UserID
