@@ -1370,14 +1370,22 @@ CREATE OR REPLACE FUNCTION LoadMCInvoices(ProblemID integer, ClientID integer) R
 LANGUAGE sql STABLE AS $$ SELECT r.* FROM ap_invoicerows(NULL) r WHERE r.ClientID = $2 AND NOT r.Voided ORDER BY r.InvoiceDate DESC $$;
 
 -- frmRemitFundsForRentalOwners: "[LoadRentalGroupRemittanceItemsByDate]" @ClientID, @GroupID, @EndDate -> the
--- owners' balances to remit (what their accounts hold up to the date).
+-- owners' transactions up to the date, one row each (an account's rows together), as the form totals and remits them:
+-- the owner (PayeeName), the account's and unit's minimum balance, the transaction's Balance, accounts and cost center.
+DROP FUNCTION IF EXISTS LoadRentalGroupRemittanceItemsByDate(integer, integer, timestamp);
 CREATE OR REPLACE FUNCTION LoadRentalGroupRemittanceItemsByDate(ClientID integer, GroupID integer, EndDate timestamp) RETURNS TABLE (UnitAccountID integer,
-  UnitID integer, AccountNumber varchar, OwnerName varchar, Amount numeric)
+  ClientID integer, AccountNumber varchar, PayeeName varchar, CostCenterID integer, CostCenter varchar, RentalMinimumBalance numeric,
+  RentalUnitID integer, UnitRentalMinimum numeric, UnitRentalIdentifier varchar, ACH boolean, ARTransactionID integer, Balance numeric,
+  DebitAccountID integer, CreditAccountID integer, TAcctID integer, ARBasis integer, APBasis integer)
 LANGUAGE sql STABLE AS $$
-  SELECT ua.UnitAccountID, ua.UnitID, ua.AccountNumber, ap_payeename(13, ua.UnitAccountID), coalesce(sum(a.Amount), 0)
-  FROM UnitAccounts ua LEFT JOIN ARTransactions a ON a.UnitAccountID = ua.UnitAccountID AND a.PostingDate <= $3 AND NOT a.IsDeleted
+  SELECT ua.UnitAccountID, ua.ClientID, ua.AccountNumber, ap_payeename(13, ua.UnitAccountID), a.CostCenterID, cc.CostCenterName,
+    coalesce(u.RentalMinimum, 0), u.UnitID, coalesce(u.RentalMinimum, 0), u.RentalIdentifier, false, a.ARTransactionID, a.Amount,
+    a.DebitAccountID, a.CreditAccountID, a.TAcctID, c.ARBasis, c.APBasis
+  FROM UnitAccounts ua JOIN Clients c ON c.ClientID = ua.ClientID LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  JOIN ARTransactions a ON a.UnitAccountID = ua.UnitAccountID AND a.PostingDate <= $3 AND NOT a.IsDeleted
+  LEFT JOIN CostCenters cc ON cc.CostCenterID = a.CostCenterID
   WHERE ua.ClientID = $1 AND (coalesce($2, 0) = 0 OR ua.GroupID = $2)
-  GROUP BY ua.UnitAccountID, ua.UnitID, ua.AccountNumber ORDER BY ua.AccountNumber
+  ORDER BY ua.AccountNumber, ua.UnitAccountID, u.UnitID, a.PostingDate, a.ARTransactionID
 $$;
 
 -- frmSelectInvoicesOptions (vendor report): "LoadVendorPaymentAndInvoiceReport2" @PayeeType, @PayeeID, @Clients (" AND (c.ClientID = 1
