@@ -1613,14 +1613,14 @@ CREATE OR REPLACE FUNCTION LoadProcessStagesFromProcessID(ProcessID integer) RET
 LANGUAGE sql STABLE AS $$ SELECT s.* FROM ProcessStages s WHERE s.ProcessID = $1 AND NOT s.IsDeleted ORDER BY s.ApprovalOrder, s.StageID $$;
 CREATE OR REPLACE FUNCTION LoadProcessStageFromID(StageID integer) RETURNS SETOF ProcessStages
 LANGUAGE sql STABLE AS $$ SELECT s.* FROM ProcessStages s WHERE s.StageID = $1 $$;
--- 060: "[SaveProcessStage]" with the stage's values -> NewID.
+-- 060: "[SaveProcessStage]" with the stage's values -> NewID; a stage saved with no name keeps an empty one (APWorkFlowStage reads a string).
 CREATE OR REPLACE FUNCTION SaveProcessStage(StageID integer, ProcessID integer, StageName text, StageType smallint, IsRestricted boolean, ApprovalCount smallint,
   ApprovalOrder smallint, RequirePrevious boolean, Active boolean, IsDeleted boolean, UserID integer) RETURNS TABLE (NewID integer)
 LANGUAGE plpgsql AS $$
 DECLARE id_ integer := $1;
 BEGIN
   IF coalesce(id_, 0) <= 0 THEN INSERT INTO ProcessStages (ProcessID) VALUES ($2) RETURNING ProcessStages.StageID INTO id_; END IF;
-  UPDATE ProcessStages s SET ProcessID = $2, StageName = $3, StageType = coalesce($4, 0), IsRestricted = coalesce($5, false), ApprovalCount = coalesce($6, 0),
+  UPDATE ProcessStages s SET ProcessID = $2, StageName = coalesce($3, ''), StageType = coalesce($4, 0), IsRestricted = coalesce($5, false), ApprovalCount = coalesce($6, 0),
     ApprovalOrder = coalesce($7, 0), RequirePrevious = coalesce($8, false), Active = coalesce($9, true), IsDeleted = coalesce($10, false) WHERE s.StageID = id_;
   RETURN QUERY SELECT id_;
 END $$;
