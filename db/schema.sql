@@ -40,10 +40,12 @@ CREATE OR REPLACE FUNCTION tsql_text(s text, list boolean DEFAULT false) RETURNS
         FROM regexp_matches(regexp_replace(CASE WHEN list THEN regexp_replace(coalesce(s, ''), '(^|,)\s*(\w+)\.(\[[^]]*\]|\w+)\s*(?=,|$)', '\1 \2.\3 AS \3', 'g') ELSE coalesce(s, '') END, '(isnull\([^()]*,\s*0\)\s*<>\s*)''''', '\10', 'gi'),
                             '(''(?:[^'']|'''')*''|\[(?:[^]]|\]\])*\]|[^''[]+)', 'g') WITH ORDINALITY AS x(m, n)) y
 $$;
-CREATE OR REPLACE FUNCTION tsql_open(name text, query text) RETURNS refcursor LANGUAGE plpgsql AS $$
+-- The values the query takes come after it (args): the query reads them as $1[1], $1[2] ... (text, cast to their types).
+DROP FUNCTION IF EXISTS tsql_open(text, text);
+CREATE OR REPLACE FUNCTION tsql_open(name text, query text, VARIADIC args text[] DEFAULT '{}') RETURNS refcursor LANGUAGE plpgsql AS $$
 BEGIN
   IF EXISTS (SELECT 1 FROM pg_cursors c WHERE c.name = tsql_open.name) THEN EXECUTE format('CLOSE %I', name); END IF;
-  EXECUTE format('DECLARE %I CURSOR WITH HOLD FOR %s', name, query);
+  EXECUTE format('DECLARE %I CURSOR WITH HOLD FOR %s', name, query) USING args;
   RETURN name;
 END $$;
 -- POWER of two integers is an integer (T-SQL gives the first argument's type), so it goes into '&'.

@@ -4037,22 +4037,22 @@ CREATE OR REPLACE FUNCTION LoadInsuranceReport(p_AllInsurance boolean, p_Days in
 RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
 BEGIN
   RETURN NEXT tsql_open('loadinsurancereport', format('SELECT %s FROM (
-      SELECT 14 AS RefType, x.VendorID AS RefID FROM Vendors x WHERE %3$s IN (0, 2) AND NOT x.IsDeleted AND (%4$s = 0 OR x.VendorID = %4$s)
-        AND (%6$L OR NOT x.InsuranceExempt) AND (%7$L OR coalesce(x.IsActive, true))
-      UNION ALL SELECT 1, x.ClientID FROM Clients x WHERE %3$s IN (1, 2) AND NOT x.IsDeleted AND (%4$s = 0 OR x.ClientID = %4$s)
-        AND (%7$L OR NOT x.InActive)) r
+      SELECT 14 AS RefType, x.VendorID AS RefID FROM Vendors x WHERE $1[2]::integer IN (0, 2) AND NOT x.IsDeleted AND ($1[3]::integer = 0 OR x.VendorID = $1[3]::integer)
+        AND ($1[5]::boolean OR NOT x.InsuranceExempt) AND ($1[6]::boolean OR coalesce(x.IsActive, true))
+      UNION ALL SELECT 1, x.ClientID FROM Clients x WHERE $1[2]::integer IN (1, 2) AND NOT x.IsDeleted AND ($1[3]::integer = 0 OR x.ClientID = $1[3]::integer)
+        AND ($1[6]::boolean OR NOT x.InActive)) r
     LEFT JOIN Vendors v ON r.RefType = 14 AND v.VendorID = r.RefID LEFT JOIN Clients c ON r.RefType = 1 AND c.ClientID = r.RefID
-    LEFT JOIN Insurance i ON NOT %5$L AND i.RefType = r.RefType AND i.RefID = r.RefID AND NOT i.IsDeleted
+    LEFT JOIN Insurance i ON NOT $1[4]::boolean AND i.RefType = r.RefType AND i.RefID = r.RefID AND NOT i.IsDeleted
     LEFT JOIN InsuranceTypes it ON it.InsuranceTypeID = i.InsuranceTypeID
-    WHERE CASE WHEN %5$L THEN NOT EXISTS (SELECT 1 FROM Insurance y WHERE y.RefType = r.RefType AND y.RefID = r.RefID AND NOT y.IsDeleted
+    WHERE CASE WHEN $1[4]::boolean THEN NOT EXISTS (SELECT 1 FROM Insurance y WHERE y.RefType = r.RefType AND y.RefID = r.RefID AND NOT y.IsDeleted
                                                                     AND coalesce(y.ExpirationDate, ''infinity'') >= LOCALTIMESTAMP::date)
-               ELSE i.InsuranceID IS NOT NULL AND (%2$L OR i.ExpirationDate <= LOCALTIMESTAMP::date + %8$s)
-                 AND (%9$L OR coalesce(i.ExpirationDate, ''infinity'') >= LOCALTIMESTAMP::date OR NOT EXISTS (SELECT 1 FROM Insurance y
+               ELSE i.InsuranceID IS NOT NULL AND ($1[1]::boolean OR i.ExpirationDate <= LOCALTIMESTAMP::date + $1[7]::integer)
+                 AND ($1[8]::boolean OR coalesce(i.ExpirationDate, ''infinity'') >= LOCALTIMESTAMP::date OR NOT EXISTS (SELECT 1 FROM Insurance y
                       WHERE y.RefType = i.RefType AND y.RefID = i.RefID AND y.InsuranceTypeID = i.InsuranceTypeID AND NOT y.IsDeleted
                         AND y.ExpirationDate > i.ExpirationDate)) END
-    ORDER BY coalesce(v.CompanyName, c.ClientName), i.ExpirationDate', tsql_text(coalesce(nullif(p_Columns, ''), 'coalesce(v.CompanyName, c.ClientName) AS [Insured Name]'), true),
-    coalesce(p_AllInsurance, true), coalesce(p_InsuredType, 2), coalesce(p_InsuredTypeID, 0), coalesce(p_ShowNoInsurance, false),
-    coalesce(p_IncludeExempt, false), coalesce(p_IncludeInactive, false), coalesce(p_Days, 30), coalesce(p_IncludeAllExpired, false)));
+    ORDER BY coalesce(v.CompanyName, c.ClientName), i.ExpirationDate', tsql_text(coalesce(nullif(p_Columns, ''), 'coalesce(v.CompanyName, c.ClientName) AS [Insured Name]'), true)),
+    coalesce(p_AllInsurance, true)::text, coalesce(p_InsuredType, 2)::text, coalesce(p_InsuredTypeID, 0)::text, coalesce(p_ShowNoInsurance, false)::text,
+    coalesce(p_IncludeExempt, false)::text, coalesce(p_IncludeInactive, false)::text, coalesce(p_Days, 30)::text, coalesce(p_IncludeAllExpired, false)::text);
 END $$;
 
 -- frmSelectNotesReportOptions (Notes Report): "LoadClientNotesForReport" (@ClientID, @Client, @ClientContact, @Unit, @UnitAccount
@@ -4066,18 +4066,18 @@ DECLARE cols text := replace(replace(tsql_text(coalesce(nullif(p_Columns, ''), '
 BEGIN
   RETURN NEXT tsql_open('loadclientnotesforreport', format('SELECT n.NoteID, %s FROM (
       SELECT 1 AS RefType, x.ClientID AS RefID, ''Association''::text AS Kind, x.ClientName::text AS Item, NULL::integer AS UnitID FROM Clients x
-        WHERE %3$L AND x.ClientID = %2$s
-      UNION ALL SELECT 25, x.ClientContactID, ''Association Contact'', x.Name, NULL FROM ClientContacts x WHERE %4$L AND x.ClientID = %2$s AND NOT x.IsDeleted
+        WHERE $1[2]::boolean AND x.ClientID = $1[1]::integer
+      UNION ALL SELECT 25, x.ClientContactID, ''Association Contact'', x.Name, NULL FROM ClientContacts x WHERE $1[3]::boolean AND x.ClientID = $1[1]::integer AND NOT x.IsDeleted
       UNION ALL SELECT 3, x.UnitID, ''Home'', x.Address1, x.UnitID FROM Units x JOIN Groups g ON g.GroupID = x.GroupID
-        WHERE %5$L AND g.ClientID = %2$s AND NOT x.IsDeleted
+        WHERE $1[4]::boolean AND g.ClientID = $1[1]::integer AND NOT x.IsDeleted
       UNION ALL SELECT 13, x.UnitAccountID, ''Homeowner Account'', x.AccountNumber, x.UnitID FROM UnitAccounts x JOIN Units y ON y.UnitID = x.UnitID
-        JOIN Groups g ON g.GroupID = y.GroupID WHERE %6$L AND g.ClientID = %2$s AND NOT x.IsDeleted) r
-    JOIN Notes n ON n.RefType = r.RefType AND n.RefID = r.RefID AND NOT n.IsDeleted AND n.NoteDate >= %8$L::timestamp
+        JOIN Groups g ON g.GroupID = y.GroupID WHERE $1[5]::boolean AND g.ClientID = $1[1]::integer AND NOT x.IsDeleted) r
+    JOIN Notes n ON n.RefType = r.RefType AND n.RefID = r.RefID AND NOT n.IsDeleted AND n.NoteDate >= $1[7]::timestamp
     LEFT JOIN Units u ON u.UnitID = r.UnitID LEFT JOIN Employees e ON e.EmployeeID = n.AuthorID LEFT JOIN NoteCategories c ON c.CategoryID = n.CategoryID
-    WHERE %7$s = 0 OR (%7$s = 1 AND NOT coalesce(n.InternalViewOnly, false)) OR (%7$s = 2 AND NOT coalesce(n.InternalViewOnly, false)
-      AND NOT coalesce(n.BoardMembersOK, false)) OR (%7$s = 3 AND coalesce(n.InternalViewOnly, false))
-    ORDER BY r.Kind, r.Item, n.NoteDate, n.NoteID', cols, coalesce(p_ClientID, 0), coalesce(p_Client, false), coalesce(p_ClientContact, false),
-    coalesce(p_Unit, false), coalesce(p_UnitAccount, false), coalesce(p_SecType, 0), coalesce(nullif(p_SinceDate, ''), '1/1/2000')));
+    WHERE $1[6]::integer = 0 OR ($1[6]::integer = 1 AND NOT coalesce(n.InternalViewOnly, false)) OR ($1[6]::integer = 2 AND NOT coalesce(n.InternalViewOnly, false)
+      AND NOT coalesce(n.BoardMembersOK, false)) OR ($1[6]::integer = 3 AND coalesce(n.InternalViewOnly, false))
+    ORDER BY r.Kind, r.Item, n.NoteDate, n.NoteID', cols), coalesce(p_ClientID, 0)::text, coalesce(p_Client, false)::text, coalesce(p_ClientContact, false)::text,
+    coalesce(p_Unit, false)::text, coalesce(p_UnitAccount, false)::text, coalesce(p_SecType, 0)::text, coalesce(nullif(p_SinceDate, ''), '1/1/2000'));
 END $$;
 
 -- frmReports (Vendor Report): "LoadVendorReportData" (@ReportType 0 all / 1 those of an association / 2 those of an activity type,
@@ -4089,18 +4089,19 @@ CREATE OR REPLACE FUNCTION LoadVendorReportData(p_ReportType integer, p_ClientID
 RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
 DECLARE grp text := CASE p_GroupBy WHEN 'c.ClientName' THEN 'c.ClientName' WHEN 'ActivityType' THEN 'a.ActivityType' END;
 BEGIN
-  RETURN NEXT tsql_open('loadvendorreportdata', format('SELECT v.VendorID, %7$s%8$s, (SELECT string_agg(coalesce(t.InsuranceType || '': '', '''')
+  RETURN NEXT tsql_open('loadvendorreportdata', format('SELECT v.VendorID, %2$s%3$s, CASE WHEN $1[6]::boolean THEN (SELECT string_agg(coalesce(t.InsuranceType || '': '', '''')
         || coalesce(i.InsuranceCompany, '''') || coalesce('' #'' || i.PolicyNumber, '''') || coalesce('' exp. '' || to_char(i.ExpirationDate, ''MM/DD/YYYY''), ''''),
         ''; '' ORDER BY i.ExpirationDate) FROM Insurance i LEFT JOIN InsuranceTypes t ON t.InsuranceTypeID = i.InsuranceTypeID
-        WHERE i.RefType = 14 AND i.RefID = v.VendorID AND NOT i.IsDeleted) AS "Insurance"
+        WHERE i.RefType = 14 AND i.RefID = v.VendorID AND NOT i.IsDeleted) END AS "Insurance"
     FROM Vendors v
       LEFT JOIN LATERAL (SELECT x.* FROM VendorContacts x WHERE x.VendorID = v.VendorID AND NOT x.IsDeleted ORDER BY x.IsPrimary DESC, x.VContactID LIMIT 1) vc ON true
       LEFT JOIN (VendorAssignments va JOIN Clients c ON c.ClientID = va.RefID AND NOT c.IsDeleted) ON va.VendorID = v.VendorID AND va.RefType = 1
-        AND NOT va.DoNotAllow AND (%2$s = 1 OR %1$L = ''c.ClientName'') AND (%2$s <> 1 OR va.RefID = %3$s)
+        AND NOT va.DoNotAllow AND ($1[2]::integer = 1 OR $1[1] = ''c.ClientName'') AND ($1[2]::integer <> 1 OR va.RefID = $1[3]::integer)
       LEFT JOIN (LinkVendorToActivityType la JOIN VendorActivityTypes a ON a.ActivityTypeID = la.ActivityTypeID AND NOT a.IsDeleted)
-        ON la.VendorID = v.VendorID AND (%2$s = 2 OR %1$L = ''a.ActivityType'') AND (%2$s <> 2 OR la.ActivityTypeID = %4$s)
-    WHERE NOT v.IsDeleted AND (NOT %5$L OR coalesce(v.IsActive, true))
-      AND (%2$s <> 1 OR va.VendorID IS NOT NULL) AND (%2$s <> 2 OR la.VendorID IS NOT NULL)
-    ORDER BY %6$s v.CompanyName, v.VendorID', coalesce(grp, ''), coalesce(p_ReportType, 0), coalesce(p_ClientID, 0), coalesce(p_ActivityTypeID, 0),
-    coalesce(p_ShowActiveOnly, false), coalesce(grp || ',', ''), coalesce(grp || ' AS "' || substr(grp, 3) || '", ', ''), tsql_text(coalesce(nullif(p_Columns, ''), 'v.CompanyName'), true)));
+        ON la.VendorID = v.VendorID AND ($1[2]::integer = 2 OR $1[1] = ''a.ActivityType'') AND ($1[2]::integer <> 2 OR la.ActivityTypeID = $1[4]::integer)
+    WHERE NOT v.IsDeleted AND (NOT $1[5]::boolean OR coalesce(v.IsActive, true))
+      AND ($1[2]::integer <> 1 OR va.VendorID IS NOT NULL) AND ($1[2]::integer <> 2 OR la.VendorID IS NOT NULL)
+    ORDER BY %1$s v.CompanyName, v.VendorID', coalesce(grp || ',', ''), coalesce(grp || ' AS "' || substr(grp, 3) || '", ', ''),
+    tsql_text(coalesce(nullif(p_Columns, ''), 'v.CompanyName'), true)), coalesce(grp, ''), coalesce(p_ReportType, 0)::text, coalesce(p_ClientID, 0)::text,
+    coalesce(p_ActivityTypeID, 0)::text, coalesce(p_ShowActiveOnly, false)::text, coalesce(p_ShowInsurance, true)::text);
 END $$;
