@@ -105,7 +105,8 @@ namespace MCBClasses.MCBTransactions
                 DataRow dr = ds.Tables["Inv"].Rows[0];
                 _invoiceModel = new Invoice(dr, connectionString, webServiceUrl, connectionType, userId);
                 // With its lines, as Save (on a void) sets the invoice's amount to their sum.
-                if (!ldt.SelectFill($@"EXEC LoadInvoiceLineItems {RefundInvoiceID.ToString()}", "ILI", ref ds, ref ermsg))
+                System.Data.OleDb.OleDbParameter[] lineParams = { BuildParam.BuildParam(System.Data.OleDb.OleDbType.Integer, RefundInvoiceID, "@InvoiceID", ParameterDirection.Input) };
+                if (!ldt.ExecuteSPFill("LoadInvoiceLineItems", ref lineParams, "ILI", ref ds, ref ermsg))
                 {
                     throw new DataException(ermsg);
                 }
