@@ -689,18 +689,12 @@ DROP FUNCTION IF EXISTS LoadVendorsForXML(text);
 CREATE OR REPLACE FUNCTION LoadVendorsForXML(WhereClause text) RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
 DECLARE w text := 'WHERE NOT v.IsDeleted ' || CASE WHEN ltrim(coalesce($1, '')) ILIKE 'and%' THEN $1 WHEN coalesce($1, '') = '' THEN '' ELSE 'AND ' || $1 END;
 BEGIN
-  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadvendorsforxml_v') THEN EXECUTE 'CLOSE loadvendorsforxml_v'; END IF;
-  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadvendorsforxml_c') THEN EXECUTE 'CLOSE loadvendorsforxml_c'; END IF;
-  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadvendorsforxml_a') THEN EXECUTE 'CLOSE loadvendorsforxml_a'; END IF;
-  EXECUTE 'DECLARE loadvendorsforxml_v CURSOR WITH HOLD FOR SELECT v.* FROM APVendorRow v ' || w || ' ORDER BY v.CompanyName';
-  EXECUTE 'DECLARE loadvendorsforxml_c CURSOR WITH HOLD FOR SELECT c.* FROM VendorContacts c JOIN APVendorRow v ON v.VendorID = c.VendorID '
-    || w || ' AND NOT c.IsDeleted ORDER BY c.VendorID, c.VContactID';
-  EXECUTE 'DECLARE loadvendorsforxml_a CURSOR WITH HOLD FOR SELECT l.LinkID AS VendorTypeID, l.VendorID, l.ActivityTypeID, t.ActivityType '
+  RETURN NEXT tsql_open('loadvendorsforxml_v', 'SELECT v.* FROM APVendorRow v ' || w || ' ORDER BY v.CompanyName');
+  RETURN NEXT tsql_open('loadvendorsforxml_c', 'SELECT c.* FROM VendorContacts c JOIN APVendorRow v ON v.VendorID = c.VendorID '
+    || w || ' AND NOT c.IsDeleted ORDER BY c.VendorID, c.VContactID');
+  RETURN NEXT tsql_open('loadvendorsforxml_a', 'SELECT l.LinkID AS VendorTypeID, l.VendorID, l.ActivityTypeID, t.ActivityType '
     || 'FROM LinkVendorToActivityType l JOIN VendorActivityTypes t ON t.ActivityTypeID = l.ActivityTypeID JOIN APVendorRow v ON v.VendorID = l.VendorID '
-    || w || ' ORDER BY l.VendorID, l.LinkID';
-  RETURN NEXT 'loadvendorsforxml_v';
-  RETURN NEXT 'loadvendorsforxml_c';
-  RETURN NEXT 'loadvendorsforxml_a';
+    || w || ' ORDER BY l.VendorID, l.LinkID');
 END $$;
 
 -- frmVendors, frmDXMain: "EXEC [CheckVendorUsage] <VendorID>" -> how many invoices and payments name the vendor.
@@ -1391,7 +1385,7 @@ $$;
 -- frmSelectInvoicesOptions (vendor report): "LoadVendorPaymentAndInvoiceReport2" @PayeeType, @PayeeID, @Clients (" AND (c.ClientID = 1
 -- OR ..."), @DateRange (" AND p.PaymentDate BETWEEN ..."), @OrderBy (its sort expressions on c, p, a, cc, i), @ShowLineItemDetail, @UserID
 -- -> one row for each payment of each of the payee's invoices (VPI) and, with the detail, the invoices' lines (a second result set),
--- handed over as cursors. The form's T-SQL sort expressions are read in PostgreSQL's words (coalesce, ||, ::text).
+-- handed over as cursors. The form's T-SQL fragments and sort expressions are read through tsql_text; a sort that fails fails the report.
 DROP FUNCTION IF EXISTS LoadVendorPaymentAndInvoiceReport2(integer, integer, text, text, text, boolean, integer);
 CREATE OR REPLACE FUNCTION LoadVendorPaymentAndInvoiceReport2(PayeeType integer, PayeeID integer, Clients text, DateRange text, OrderBy text,
   ShowLineItemDetail boolean, UserID integer) RETURNS SETOF refcursor LANGUAGE plpgsql AS $f$
@@ -1405,25 +1399,17 @@ DECLARE
     JOIN Payments p ON p.PaymentID = x.PaymentID AND NOT p.Voided AND NOT p.IsDeleted
     LEFT JOIN Accounts a ON a.AccountID = p.PaymentGLAccountID LEFT JOIN Accounts ia ON ia.AccountID = i.PaymentGLAccountID
     LEFT JOIN CostCenters cc ON cc.CostCenterID = p.PaymentCCID
-    WHERE i.PayeeType = %s AND (%s = 0 OR i.PayeeID = %s) AND NOT i.Voided %s %s$q$,
-    coalesce($1, 0), coalesce($2, 0), coalesce($2, 0), coalesce($3, ''), coalesce($4, ''));
-  o text := regexp_replace(replace(regexp_replace(coalesce($5, ''), 'ISNULL\(', 'coalesce(', 'gi'), ' + ', ' || '),
-    'CONVERT\(nvarchar\(50\), ([a-z.]+)\)', '\1::text', 'gi');
+    WHERE i.PayeeType = $1[1]::integer AND ($1[2]::integer = 0 OR i.PayeeID = $1[2]::integer) AND NOT i.Voided %s %s$q$,
+    tsql_text($3), tsql_text($4));
+  o text := tsql_text($5);
 BEGIN
-  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'vendorpaymentreport_p') THEN EXECUTE 'CLOSE vendorpaymentreport_p'; END IF;
-  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'vendorpaymentreport_l') THEN EXECUTE 'CLOSE vendorpaymentreport_l'; END IF;
-  BEGIN
-    EXECUTE 'DECLARE vendorpaymentreport_p CURSOR WITH HOLD FOR ' || q || ' ORDER BY ' || CASE WHEN o <> '' THEN o || ', ' ELSE '' END || 'p.PaymentDate, p.PaymentID, i.InvoiceID';
-  EXCEPTION WHEN syntax_error OR undefined_function OR datatype_mismatch OR invalid_text_representation OR undefined_column THEN
-    EXECUTE 'DECLARE vendorpaymentreport_p CURSOR WITH HOLD FOR ' || q || ' ORDER BY p.PaymentDate, p.PaymentID, i.InvoiceID';
-  END;
-  RETURN NEXT 'vendorpaymentreport_p';
+  RETURN NEXT tsql_open('vendorpaymentreport_p', q || ' ORDER BY ' || CASE WHEN o <> '' THEN o || ', ' ELSE '' END || 'p.PaymentDate, p.PaymentID, i.InvoiceID',
+    coalesce($1, 0)::text, coalesce($2, 0)::text);
   IF coalesce($6, false) THEN
-    EXECUTE $l$DECLARE vendorpaymentreport_l CURSOR WITH HOLD FOR SELECT l.LineItemID, l.InvoiceID, l.Amount, l.Description, l.PostingDate, l.VendorCredit,
+    RETURN NEXT tsql_open('vendorpaymentreport_l', $l$SELECT l.LineItemID, l.InvoiceID, l.Amount, l.Description, l.PostingDate, l.VendorCredit,
         coalesce(e.AccountNumber || ' - ' || e.AccountName, '') AS ExpenseAccount, coalesce(lc.CostCenterName, '') AS CostCenter
       FROM InvoiceLineItems l LEFT JOIN Accounts e ON e.AccountID = l.ExpenseGLAccountID LEFT JOIN CostCenters lc ON lc.CostCenterID = l.CostCenterID
-      WHERE l.InvoiceID IN (SELECT v.InvoiceID FROM ($l$ || q || ') v) ORDER BY l.InvoiceID, l.LineItemID';
-    RETURN NEXT 'vendorpaymentreport_l';
+      WHERE l.InvoiceID IN (SELECT v.InvoiceID FROM ($l$ || q || ') v) ORDER BY l.InvoiceID, l.LineItemID', coalesce($1, 0)::text, coalesce($2, 0)::text);
   END IF;
 END $f$;
 

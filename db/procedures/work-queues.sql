@@ -2586,12 +2586,8 @@ $$;
 CREATE OR REPLACE FUNCTION GetViolationBatchPrintOverrides()
 RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
 BEGIN
-  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'getviolationbatchprintoverrides_override') THEN EXECUTE 'CLOSE getviolationbatchprintoverrides_override'; END IF;
-  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'getviolationbatchprintoverrides_max') THEN EXECUTE 'CLOSE getviolationbatchprintoverrides_max'; END IF;
-  EXECUTE 'DECLARE getviolationbatchprintoverrides_override CURSOR WITH HOLD FOR
-    SELECT s.SettingValue AS SettingsValue, s.SettingValue AS SettingsValues FROM Settings s WHERE s.SettingName = ''OverrideViolationBulkPrint''';
-  EXECUTE 'DECLARE getviolationbatchprintoverrides_max CURSOR WITH HOLD FOR
-    SELECT s.SettingValue AS SettingsValue FROM Settings s WHERE s.SettingName = ''ViolationBulkPrintBatchMax'' AND coalesce(s.SettingValue, '''') <> ''''';
-  RETURN NEXT 'getviolationbatchprintoverrides_override';
-  RETURN NEXT 'getviolationbatchprintoverrides_max';
+  RETURN NEXT tsql_open('getviolationbatchprintoverrides_override',
+    'SELECT s.SettingValue AS SettingsValue, s.SettingValue AS SettingsValues FROM Settings s WHERE s.SettingName = ''OverrideViolationBulkPrint''');
+  RETURN NEXT tsql_open('getviolationbatchprintoverrides_max',
+    'SELECT s.SettingValue AS SettingsValue FROM Settings s WHERE s.SettingName = ''ViolationBulkPrintBatchMax'' AND coalesce(s.SettingValue, '''') <> ''''');
 END $$;
