@@ -18,6 +18,10 @@ LANGUAGE sql STABLE AS $$
   END
 $$;
 
+-- frmRecurringInvoices, frmMemorizedInvoices (Generate): "SELECT dbo.GetPayeeName(<PayeeType>, <PayeeID>)" -> the payee's name.
+CREATE OR REPLACE FUNCTION GetPayeeName(PayeeType integer, PayeeID integer) RETURNS varchar
+LANGUAGE sql STABLE AS $$ SELECT ap_payeename($1, $2) $$;
+
 -- An invoice as the invoice forms read it (Invoice(dr)): its columns, the association's and payee's
 -- names, and its last payment.
 CREATE OR REPLACE FUNCTION ap_invoicerows(InvoiceID integer) RETURNS TABLE (
