@@ -98,7 +98,7 @@ Public Class Issue32PayablesTests
         Assert.Equal(1, Fill("EXEC LoadPaymentsForPositivePayOutput 1, '1/1/2025'").Rows.Count)
     End Sub
     ' Central disbursing (AP > Central Disbursing): the window lists the management company's own accounts and, as
-    ' pending transfers and payments, the associations' payments made through it (GL-1003, BSE-2003) alone.
+    ' pending transfers, the associations' payments made through it (GL-1003, BSE-2003) alone.
     <Fact>
     Public Sub CentralDisbursing_ListsItsAccountsAndTheAssociationsPendingPayments()
         Sta.Run(Sub()
@@ -108,7 +108,7 @@ Public Class Issue32PayablesTests
                             Dim cells = Function(grid As DataGridView, col As Integer) grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(col).Value)).ToArray()
                             Assert.Equal({"1000|Disbursing Cash", "2100|Due to Associations"}, f.dgMain.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(0).Value & "|" & r.Cells(1).Value).OrderBy(Function(x) x).ToArray())
                             Assert.Equal({"Bright Spark Electric", "Greenway Landscaping"}, cells(f.dgPendingTransfers, 2).OrderBy(Function(x) x).ToArray())
-                            Assert.Equal(2, f.dgPendingPayments.Rows.Count)
+                            Assert.Equal(0, f.dgPendingPayments.Rows.Count) ' the pending payments are the transfers made (issue 45.4): none yet
                         End Using
                     End Using
                 End Sub)
