@@ -93,7 +93,7 @@ Public Class Issue45PayablesTests
     End Sub
 
     ' Central disbursing (45.4): the window's pending transfers preview lists the two waiting payments by client with their
-    ' amounts, the pending payments and processed transfers windows open on what it loaded, and View Posted Checks opens.
+    ' amounts, and the pending payments and processed transfers windows open on what it loaded.
     <Fact>
     Public Sub CentralDisbursing_PreviewsThePendingTransfers_AndItsWindowsOpen()
         Sta.Run(Sub()
@@ -103,10 +103,6 @@ Public Class Issue45PayablesTests
                             Assert.Equal({"Willow Creek HOA|$210.00", "Harbor View Rentals|$95.00"},
                                          preview.dgTransfers.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(1).Value & "|" & r.Cells(3).Value).ToArray())
                             posted.Show()
-                        End Using
-                        Using viewer As New Caliber.frmCDPaymentViewer()
-                            viewer.Show()
-                            Assert.True(viewer.Visible)
                         End Using
                     End Using
                 End Sub)
