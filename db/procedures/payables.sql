@@ -18,6 +18,10 @@ LANGUAGE sql STABLE AS $$
   END
 $$;
 
+-- frmRecurringInvoices, frmMemorizedInvoices (Generate): "SELECT dbo.GetPayeeName(<PayeeType>, <PayeeID>)" -> the payee's name.
+CREATE OR REPLACE FUNCTION GetPayeeName(PayeeType integer, PayeeID integer) RETURNS varchar
+LANGUAGE sql STABLE AS $$ SELECT ap_payeename($1, $2) $$;
+
 -- An invoice as the invoice forms read it (Invoice(dr)): its columns, the association's and payee's
 -- names, and its last payment.
 CREATE OR REPLACE FUNCTION ap_invoicerows(InvoiceID integer) RETURNS TABLE (
@@ -644,16 +648,21 @@ LANGUAGE sql STABLE AS $$
   WHERE lower(v.CompanyName) = lower($1) AND NOT v.IsDeleted ORDER BY v.VendorID
 $$;
 
--- frmInvoiceEntry, frmVendorCredit: "EXEC LoadVendorsForClientShort <ClientID>" -> the vendors the
--- association may use (assigned ones first).
-CREATE OR REPLACE FUNCTION LoadVendorsForClientShort(ClientID integer) RETURNS TABLE (VendorID integer, CompanyName varchar, VendorCode varchar,
+-- frmInvoiceEntry, frmVendorCredit: "EXEC LoadVendorsForClientShort <ClientID>[, 'true']" -> the vendors the
+-- association may use (assigned ones first), inactive ones too (the callers list them only for the invoice or credit
+-- that names them), with VendorName, Address1 and PaymentTypesTerms ("<types accepted>:<terms>"); the entry form's
+-- second argument ('true') asks for the columns both callers get.
+DROP FUNCTION IF EXISTS LoadVendorsForClientShort(integer);
+CREATE OR REPLACE FUNCTION LoadVendorsForClientShort(ClientID integer, Extended text DEFAULT 'false') RETURNS TABLE (VendorID integer, CompanyName varchar, VendorCode varchar,
   CheckDisplayName varchar, AcctTermsID integer, PaymentTypesAccepted integer, CombinePayments boolean, Requires1099 boolean,
-  InsuranceExempt boolean, Assigned boolean, DoNotAllow boolean, AccountNumber varchar)
+  InsuranceExempt boolean, Assigned boolean, DoNotAllow boolean, AccountNumber varchar, VendorName varchar, IsActive boolean, Address1 varchar,
+  PaymentTypesTerms text, ACHActive boolean)
 LANGUAGE sql STABLE AS $$
   SELECT v.VendorID, v.CompanyName, v.VendorCode, v.CheckDisplayName, v.AcctTermsID, v.PaymentTypesAccepted, v.CombinePayments, v.Requires1099,
-    v.InsuranceExempt, va.VendorID IS NOT NULL, coalesce(va.DoNotAllow, false), va.AccountNumber
+    v.InsuranceExempt, va.VendorID IS NOT NULL, coalesce(va.DoNotAllow, false), va.AccountNumber, v.CompanyName, v.IsActive, v.Address1,
+    coalesce(v.PaymentTypesAccepted, 0) || ':' || coalesce(v.AcctTermsID, 0), v.ACHActive
   FROM Vendors v LEFT JOIN VendorAssignments va ON va.VendorID = v.VendorID AND va.RefType = 1 AND va.RefID = $1
-  WHERE NOT v.IsDeleted AND v.IsActive AND NOT coalesce(va.DoNotAllow, false)
+  WHERE NOT v.IsDeleted AND NOT coalesce(va.DoNotAllow, false)
   ORDER BY va.VendorID IS NULL, v.CompanyName
 $$;
 
@@ -684,18 +693,12 @@ DROP FUNCTION IF EXISTS LoadVendorsForXML(text);
 CREATE OR REPLACE FUNCTION LoadVendorsForXML(WhereClause text) RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
 DECLARE w text := 'WHERE NOT v.IsDeleted ' || CASE WHEN ltrim(coalesce($1, '')) ILIKE 'and%' THEN $1 WHEN coalesce($1, '') = '' THEN '' ELSE 'AND ' || $1 END;
 BEGIN
-  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadvendorsforxml_v') THEN EXECUTE 'CLOSE loadvendorsforxml_v'; END IF;
-  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadvendorsforxml_c') THEN EXECUTE 'CLOSE loadvendorsforxml_c'; END IF;
-  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'loadvendorsforxml_a') THEN EXECUTE 'CLOSE loadvendorsforxml_a'; END IF;
-  EXECUTE 'DECLARE loadvendorsforxml_v CURSOR WITH HOLD FOR SELECT v.* FROM APVendorRow v ' || w || ' ORDER BY v.CompanyName';
-  EXECUTE 'DECLARE loadvendorsforxml_c CURSOR WITH HOLD FOR SELECT c.* FROM VendorContacts c JOIN APVendorRow v ON v.VendorID = c.VendorID '
-    || w || ' AND NOT c.IsDeleted ORDER BY c.VendorID, c.VContactID';
-  EXECUTE 'DECLARE loadvendorsforxml_a CURSOR WITH HOLD FOR SELECT l.LinkID AS VendorTypeID, l.VendorID, l.ActivityTypeID, t.ActivityType '
+  RETURN NEXT tsql_open('loadvendorsforxml_v', 'SELECT v.* FROM APVendorRow v ' || w || ' ORDER BY v.CompanyName');
+  RETURN NEXT tsql_open('loadvendorsforxml_c', 'SELECT c.* FROM VendorContacts c JOIN APVendorRow v ON v.VendorID = c.VendorID '
+    || w || ' AND NOT c.IsDeleted ORDER BY c.VendorID, c.VContactID');
+  RETURN NEXT tsql_open('loadvendorsforxml_a', 'SELECT l.LinkID AS VendorTypeID, l.VendorID, l.ActivityTypeID, t.ActivityType '
     || 'FROM LinkVendorToActivityType l JOIN VendorActivityTypes t ON t.ActivityTypeID = l.ActivityTypeID JOIN APVendorRow v ON v.VendorID = l.VendorID '
-    || w || ' ORDER BY l.VendorID, l.LinkID';
-  RETURN NEXT 'loadvendorsforxml_v';
-  RETURN NEXT 'loadvendorsforxml_c';
-  RETURN NEXT 'loadvendorsforxml_a';
+    || w || ' ORDER BY l.VendorID, l.LinkID');
 END $$;
 
 -- frmVendors, frmDXMain: "EXEC [CheckVendorUsage] <VendorID>" -> how many invoices and payments name the vendor.
@@ -987,18 +990,20 @@ $$;
 
 -- frmRecurringInvoices, frmMemorizedInvoices: "EXEC LoadAllRecurringInvoices '<criteria>'": the caller hands
 -- the filter as SQL text (" AND (i.ClientID = 1 OR ...)", categories, last used, schedule), which runs
--- against the recurring invoices i; T-SQL's ISNULL and dbo. in it are read as PostgreSQL's.
-CREATE OR REPLACE FUNCTION LoadAllRecurringInvoices(Criteria text) RETURNS TABLE (InvoiceID integer, ClientID integer, ClientName varchar,
-  IsRentalClient boolean, PayeeType integer, PayeeID integer, PayeeTypeName text, Payee varchar, RecurringDescription varchar, CategoryID integer,
-  Category varchar, InvoiceTotal numeric, InvoiceDate timestamp, SchFrequency integer, SchStartDate timestamp, SchEndType integer, SchEndDate timestamp)
+-- against the recurring invoices i; T-SQL's ISNULL and dbo. in it are read as PostgreSQL's. Each row is the invoice
+-- as Invoice(dr) reads it (APInvoiceRow), then the grid's columns.
+DROP FUNCTION IF EXISTS LoadAllRecurringInvoices(text);
+CREATE OR REPLACE VIEW APRecurringInvoiceRow AS SELECT r.*, false AS IsRentalClient, ''::text AS PayeeTypeName, ''::varchar AS Payee,
+  0 AS CategoryID, ''::varchar AS Category, 0::numeric AS InvoiceTotal FROM ap_invoicerows(NULL) r WHERE false;
+CREATE OR REPLACE FUNCTION LoadAllRecurringInvoices(Criteria text) RETURNS SETOF APRecurringInvoiceRow
 LANGUAGE plpgsql STABLE AS $$
 BEGIN
   RETURN QUERY EXECUTE
-    'SELECT i.InvoiceID, i.ClientID, c.ClientName, false, i.PayeeType, i.PayeeID,
+    'SELECT r.*, false,
        CASE i.PayeeType WHEN 14 THEN ''Vendor'' WHEN 402 THEN ''Other Payee'' WHEN 13 THEN ''Homeowner'' ELSE ''Employee'' END,
-       ap_payeename(i.PayeeType, i.PayeeID), i.RecurringDescription, i.RecInvCategoryID, rc.Category, i.Amount, i.InvoiceDate,
-       i.SchFrequency, i.SchStartDate, i.SchEndType, i.SchEndDate
-     FROM Invoices i LEFT JOIN Clients c ON c.ClientID = i.ClientID LEFT JOIN RecurringInvoiceCategories rc ON rc.CategoryID = i.RecInvCategoryID
+       ap_payeename(i.PayeeType, i.PayeeID), i.RecInvCategoryID, rc.Category, i.Amount
+     FROM Invoices i JOIN ap_invoicerows(NULL) r ON r.InvoiceID = i.InvoiceID LEFT JOIN Clients c ON c.ClientID = i.ClientID
+     LEFT JOIN RecurringInvoiceCategories rc ON rc.CategoryID = i.RecInvCategoryID
      WHERE i.Recurring AND NOT i.IsDeleted AND NOT i.Voided '
     || replace(replace(coalesce($1, ''), 'ISNULL(', 'coalesce('), 'dbo.', '')
     || ' ORDER BY c.ClientName, i.RecurringDescription';
@@ -1165,9 +1170,15 @@ CREATE OR REPLACE FUNCTION LoadClientPaymentAccounts(ClientID integer) RETURNS T
 LANGUAGE sql STABLE AS $$ SELECT * FROM ap_glaccounts($1, 3) $$;
 
 -- frmInvoiceEntry: "EXEC [LoadInvoicePaymentGLAccountsAI] <ClientID>, 1" -> the bank accounts an invoice is paid from.
+-- AccountDisplayName, the bank's UseAdvancedIntegration and the account's Inactive as the form reads them.
+DROP FUNCTION IF EXISTS LoadInvoicePaymentGLAccountsAI(integer, integer);
 CREATE OR REPLACE FUNCTION LoadInvoicePaymentGLAccountsAI(ClientID integer, Active integer) RETURNS TABLE (AccountID integer, ClientID integer, AccountNumber varchar,
-  AccountName varchar, DisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer)
-LANGUAGE sql STABLE AS $$ SELECT * FROM ap_glaccounts($1, 3) $$;
+  AccountName varchar, AccountDisplayName text, AccountTypeID integer, Budgeted boolean, IsBankLink boolean, BankID integer,
+  UseAdvancedIntegration integer, Inactive boolean)
+LANGUAGE sql STABLE AS $$
+  SELECT g.*, coalesce(b.UseAdvancedIntegration, 0), a.Inactive FROM ap_glaccounts($1, 3) g JOIN Accounts a ON a.AccountID = g.AccountID
+  LEFT JOIN Banks b ON b.BankID = g.BankID
+$$;
 
 -- frmAPPaymentAccounts: "[LoadAllPaymentGLAccounts]" (no arguments) -> every association's bank accounts.
 DROP FUNCTION IF EXISTS LoadAllPaymentGLAccounts(integer);
@@ -1255,9 +1266,10 @@ LANGUAGE sql STABLE AS $$
   FROM ClientContacts cc WHERE cc.ClientID = $1 AND coalesce(cc.AuthorizedSigner, false) AND NOT cc.IsDeleted ORDER BY cc.Name) c
 $$;
 
--- Check printing: "EXEC CreatePaymentImage <void 0|1>, <PaymentID>, <page>" records the printed page.
-CREATE OR REPLACE FUNCTION CreatePaymentImage(IsVoid integer, PaymentID integer, PageNumber integer) RETURNS TABLE (PaymentImageID integer)
-LANGUAGE sql AS $$ INSERT INTO PaymentImages (PaymentID, PageNumber, IsVoid) VALUES ($2, $3, coalesce($1, 0) <> 0) RETURNING PaymentImageID $$;
+-- Check printing: "EXEC CreatePaymentImage <0 check|1 stub>, <PaymentID>, <page>" records the printed page.
+DROP FUNCTION IF EXISTS CreatePaymentImage(integer, integer, integer);
+CREATE OR REPLACE FUNCTION CreatePaymentImage(ImageType integer, PaymentID integer, PageNumber integer) RETURNS TABLE (PaymentImageID integer)
+LANGUAGE sql AS $$ INSERT INTO PaymentImages (PaymentID, PageNumber, ImageType) VALUES ($2, $3, coalesce($1, 0)) RETURNING PaymentImageID $$;
 
 -- Payment viewer, frmViewPayment, 060: "EXEC GetCheckImages <PaymentID>" -> the payment's page images.
 CREATE OR REPLACE FUNCTION GetCheckImages(PaymentID integer) RETURNS SETOF PaymentImages
@@ -1356,20 +1368,28 @@ CREATE OR REPLACE FUNCTION LoadMCInvoices(ProblemID integer, ClientID integer) R
 LANGUAGE sql STABLE AS $$ SELECT r.* FROM ap_invoicerows(NULL) r WHERE r.ClientID = $2 AND NOT r.Voided ORDER BY r.InvoiceDate DESC $$;
 
 -- frmRemitFundsForRentalOwners: "[LoadRentalGroupRemittanceItemsByDate]" @ClientID, @GroupID, @EndDate -> the
--- owners' balances to remit (what their accounts hold up to the date).
+-- owners' transactions up to the date, one row each (an account's rows together), as the form totals and remits them:
+-- the owner (PayeeName), the account's and unit's minimum balance, the transaction's Balance, accounts and cost center.
+DROP FUNCTION IF EXISTS LoadRentalGroupRemittanceItemsByDate(integer, integer, timestamp);
 CREATE OR REPLACE FUNCTION LoadRentalGroupRemittanceItemsByDate(ClientID integer, GroupID integer, EndDate timestamp) RETURNS TABLE (UnitAccountID integer,
-  UnitID integer, AccountNumber varchar, OwnerName varchar, Amount numeric)
+  ClientID integer, AccountNumber varchar, PayeeName varchar, CostCenterID integer, CostCenter varchar, RentalMinimumBalance numeric,
+  RentalUnitID integer, UnitRentalMinimum numeric, UnitRentalIdentifier varchar, ACH boolean, ARTransactionID integer, Balance numeric,
+  DebitAccountID integer, CreditAccountID integer, TAcctID integer, ARBasis integer, APBasis integer)
 LANGUAGE sql STABLE AS $$
-  SELECT ua.UnitAccountID, ua.UnitID, ua.AccountNumber, ap_payeename(13, ua.UnitAccountID), coalesce(sum(a.Amount), 0)
-  FROM UnitAccounts ua LEFT JOIN ARTransactions a ON a.UnitAccountID = ua.UnitAccountID AND a.PostingDate <= $3 AND NOT a.IsDeleted
+  SELECT ua.UnitAccountID, ua.ClientID, ua.AccountNumber, ap_payeename(13, ua.UnitAccountID), a.CostCenterID, cc.CostCenterName,
+    coalesce(u.RentalMinimum, 0), u.UnitID, coalesce(u.RentalMinimum, 0), u.RentalIdentifier, false, a.ARTransactionID, a.Amount,
+    a.DebitAccountID, a.CreditAccountID, a.TAcctID, c.ARBasis, c.APBasis
+  FROM UnitAccounts ua JOIN Clients c ON c.ClientID = ua.ClientID LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  JOIN ARTransactions a ON a.UnitAccountID = ua.UnitAccountID AND a.PostingDate <= $3 AND NOT a.IsDeleted
+  LEFT JOIN CostCenters cc ON cc.CostCenterID = a.CostCenterID
   WHERE ua.ClientID = $1 AND (coalesce($2, 0) = 0 OR ua.GroupID = $2)
-  GROUP BY ua.UnitAccountID, ua.UnitID, ua.AccountNumber ORDER BY ua.AccountNumber
+  ORDER BY ua.AccountNumber, ua.UnitAccountID, u.UnitID, a.PostingDate, a.ARTransactionID
 $$;
 
 -- frmSelectInvoicesOptions (vendor report): "LoadVendorPaymentAndInvoiceReport2" @PayeeType, @PayeeID, @Clients (" AND (c.ClientID = 1
 -- OR ..."), @DateRange (" AND p.PaymentDate BETWEEN ..."), @OrderBy (its sort expressions on c, p, a, cc, i), @ShowLineItemDetail, @UserID
 -- -> one row for each payment of each of the payee's invoices (VPI) and, with the detail, the invoices' lines (a second result set),
--- handed over as cursors. The form's T-SQL sort expressions are read in PostgreSQL's words (coalesce, ||, ::text).
+-- handed over as cursors. The form's T-SQL fragments and sort expressions are read through tsql_text; a sort that fails fails the report.
 DROP FUNCTION IF EXISTS LoadVendorPaymentAndInvoiceReport2(integer, integer, text, text, text, boolean, integer);
 CREATE OR REPLACE FUNCTION LoadVendorPaymentAndInvoiceReport2(PayeeType integer, PayeeID integer, Clients text, DateRange text, OrderBy text,
   ShowLineItemDetail boolean, UserID integer) RETURNS SETOF refcursor LANGUAGE plpgsql AS $f$
@@ -1383,25 +1403,17 @@ DECLARE
     JOIN Payments p ON p.PaymentID = x.PaymentID AND NOT p.Voided AND NOT p.IsDeleted
     LEFT JOIN Accounts a ON a.AccountID = p.PaymentGLAccountID LEFT JOIN Accounts ia ON ia.AccountID = i.PaymentGLAccountID
     LEFT JOIN CostCenters cc ON cc.CostCenterID = p.PaymentCCID
-    WHERE i.PayeeType = %s AND (%s = 0 OR i.PayeeID = %s) AND NOT i.Voided %s %s$q$,
-    coalesce($1, 0), coalesce($2, 0), coalesce($2, 0), coalesce($3, ''), coalesce($4, ''));
-  o text := regexp_replace(replace(regexp_replace(coalesce($5, ''), 'ISNULL\(', 'coalesce(', 'gi'), ' + ', ' || '),
-    'CONVERT\(nvarchar\(50\), ([a-z.]+)\)', '\1::text', 'gi');
+    WHERE i.PayeeType = $1[1]::integer AND ($1[2]::integer = 0 OR i.PayeeID = $1[2]::integer) AND NOT i.Voided %s %s$q$,
+    tsql_text($3), tsql_text($4));
+  o text := tsql_text($5);
 BEGIN
-  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'vendorpaymentreport_p') THEN EXECUTE 'CLOSE vendorpaymentreport_p'; END IF;
-  IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'vendorpaymentreport_l') THEN EXECUTE 'CLOSE vendorpaymentreport_l'; END IF;
-  BEGIN
-    EXECUTE 'DECLARE vendorpaymentreport_p CURSOR WITH HOLD FOR ' || q || ' ORDER BY ' || CASE WHEN o <> '' THEN o || ', ' ELSE '' END || 'p.PaymentDate, p.PaymentID, i.InvoiceID';
-  EXCEPTION WHEN syntax_error OR undefined_function OR datatype_mismatch OR invalid_text_representation OR undefined_column THEN
-    EXECUTE 'DECLARE vendorpaymentreport_p CURSOR WITH HOLD FOR ' || q || ' ORDER BY p.PaymentDate, p.PaymentID, i.InvoiceID';
-  END;
-  RETURN NEXT 'vendorpaymentreport_p';
+  RETURN NEXT tsql_open('vendorpaymentreport_p', q || ' ORDER BY ' || CASE WHEN o <> '' THEN o || ', ' ELSE '' END || 'p.PaymentDate, p.PaymentID, i.InvoiceID',
+    coalesce($1, 0)::text, coalesce($2, 0)::text);
   IF coalesce($6, false) THEN
-    EXECUTE $l$DECLARE vendorpaymentreport_l CURSOR WITH HOLD FOR SELECT l.LineItemID, l.InvoiceID, l.Amount, l.Description, l.PostingDate, l.VendorCredit,
+    RETURN NEXT tsql_open('vendorpaymentreport_l', $l$SELECT l.LineItemID, l.InvoiceID, l.Amount, l.Description, l.PostingDate, l.VendorCredit,
         coalesce(e.AccountNumber || ' - ' || e.AccountName, '') AS ExpenseAccount, coalesce(lc.CostCenterName, '') AS CostCenter
       FROM InvoiceLineItems l LEFT JOIN Accounts e ON e.AccountID = l.ExpenseGLAccountID LEFT JOIN CostCenters lc ON lc.CostCenterID = l.CostCenterID
-      WHERE l.InvoiceID IN (SELECT v.InvoiceID FROM ($l$ || q || ') v) ORDER BY l.InvoiceID, l.LineItemID';
-    RETURN NEXT 'vendorpaymentreport_l';
+      WHERE l.InvoiceID IN (SELECT v.InvoiceID FROM ($l$ || q || ') v) ORDER BY l.InvoiceID, l.LineItemID', coalesce($1, 0)::text, coalesce($2, 0)::text);
   END IF;
 END $f$;
 
@@ -1435,35 +1447,56 @@ CREATE VIEW APCDAccountRow AS
 CREATE OR REPLACE FUNCTION LoadCDChartOfAccounts() RETURNS SETOF APCDAccountRow
 LANGUAGE sql STABLE AS $$ SELECT a.* FROM APCDAccountRow a WHERE a.ClientID = -1 AND NOT a.IsDeleted ORDER BY a.AccountNumber $$;
 
--- frmCentralDisbursing: the associations' payments made by central disbursing (PaymentType -3) waiting for it: not printed, not
--- voided, their invoices not yet linked to a disbursing payment (SaveCDPaymentLink keeps the invoice as OriginalPaymentID).
+-- frmCentralDisbursing: the associations' payments made by central disbursing (PaymentType -3) waiting to be transferred: not
+-- printed, not voided, in no transfer yet (a CDInvoiceItems row of PhantomInvoice.PostAndSave keeps the payment as PaymentID).
 CREATE OR REPLACE FUNCTION cd_pendingpayments() RETURNS SETOF APPaymentRow
 LANGUAGE sql STABLE AS $$
   SELECT * FROM ap_paymentrows(NULL, NULL) p WHERE p.PaymentType = -3 AND p.ClientID > 0 AND NOT p.Printed AND NOT p.Voided
-    AND NOT EXISTS (SELECT 1 FROM CDPaymentLinks l JOIN LinkInvoiceToPayment k ON k.InvoiceID = l.OriginalPaymentID AND NOT k.IsDeleted
-                    WHERE k.PaymentID = p.PaymentID AND NOT l.IsDeleted)
+    AND NOT EXISTS (SELECT 1 FROM CDInvoiceItems ci JOIN CDInvoices c ON c.ID = ci.CDInvoiceID WHERE ci.PaymentID = p.PaymentID AND NOT ci.IsDeleted AND NOT c.IsDeleted)
 $$;
-CREATE OR REPLACE FUNCTION LoadPendingCDTransactions() RETURNS SETOF APPaymentRow
-LANGUAGE sql STABLE AS $$ SELECT * FROM cd_pendingpayments() p ORDER BY p.PaymentDate, p.PaymentID $$;
-CREATE OR REPLACE FUNCTION LoadPendingCDPayments() RETURNS SETOF APPaymentRow
-LANGUAGE sql STABLE AS $$ SELECT * FROM cd_pendingpayments() p ORDER BY p.PayeeName, p.PaymentID $$;
+-- The pending transfers (OpenItems of frmCDTransferPreview): each payment with its payee's CombinePayments, by client and payee.
+DROP FUNCTION IF EXISTS LoadPendingCDTransactions();
+DROP FUNCTION IF EXISTS LoadPendingCDTransactionDetails();
+DROP VIEW IF EXISTS APCDTransferRow;
+CREATE VIEW APCDTransferRow AS SELECT p.*, false AS CombinePayments FROM ap_paymentrows(NULL, NULL) p WHERE false;
+CREATE OR REPLACE FUNCTION LoadPendingCDTransactions() RETURNS SETOF APCDTransferRow
+LANGUAGE sql STABLE AS $$
+  SELECT p.*, coalesce(v.CombinePayments, false) FROM cd_pendingpayments() p LEFT JOIN Vendors v ON p.PayeeType = 14 AND v.VendorID = p.PayeeID
+  ORDER BY p.ClientID, p.PayeeID, p.PayeeType, p.PaymentDate, p.PaymentID
+$$;
+-- The transfers made and not yet paid by a disbursing check (CDInvoices; frmCDPayments, frmPostedTransfers): CDInvoiceID, payee, amount,
+-- the account PostAndSave credited and its ledger transaction.
+DROP FUNCTION IF EXISTS LoadPendingCDPayments();
+CREATE OR REPLACE FUNCTION LoadPendingCDPayments() RETURNS TABLE (CDInvoiceID integer, PayeeName varchar, PayeeID integer, PayeeType integer,
+  Amount numeric, AccountID integer, GLTransactionID integer, TransferDate timestamp)
+LANGUAGE sql STABLE AS $$
+  SELECT c.ID, ap_payeename(c.PayeeType, c.PayeeID), c.PayeeID, c.PayeeType, c.Amount, c.PaymentGLAccountID, c.GLTransactionID, c.TransferDate
+  FROM CDInvoices c WHERE NOT c.IsDeleted AND NOT coalesce(c.Paid, false) ORDER BY 2, c.ID
+$$;
 
--- frmCentralDisbursing: what each waiting payment pays (its applied lines).
+-- frmCentralDisbursing: what each waiting payment pays (its applied lines), with the payment's client, payee and date.
 CREATE OR REPLACE FUNCTION LoadPendingCDTransactionDetails() RETURNS TABLE (ID integer, PaymentID integer, InvoiceID integer, InvoiceNumber varchar,
   LineItemID integer, AccountID integer, AccountName text, CostCenterID integer, CostCenterName varchar, Description varchar, Amount numeric, Applied numeric,
-  Balance numeric, VendorCode varchar)
+  Balance numeric, VendorCode varchar, ClientID integer, PayeeID integer, PayeeType integer, CombinePayments boolean, PaymentDate timestamp)
 LANGUAGE sql STABLE AS $$
-  SELECT d.* FROM cd_pendingpayments() p, LATERAL LoadPaymentDetails(p.PaymentID) d
+  SELECT d.*, p.ClientID, p.PayeeID, p.PayeeType, p.CombinePayments, p.PaymentDate FROM LoadPendingCDTransactions() p, LATERAL LoadPaymentDetails(p.PaymentID) d
 $$;
-CREATE OR REPLACE FUNCTION LoadPendingCDPaymentDetails() RETURNS TABLE (ID integer, PaymentID integer, InvoiceID integer, InvoiceNumber varchar,
-  LineItemID integer, AccountID integer, AccountName text, CostCenterID integer, CostCenterName varchar, Description varchar, Amount numeric, Applied numeric,
-  Balance numeric, VendorCode varchar)
-LANGUAGE sql STABLE AS $$ SELECT * FROM LoadPendingCDTransactionDetails() $$;
+-- The payments each transfer holds (CDInvoiceItems), as the disbursing check pays them: the check debits the account the transfer credited.
+DROP FUNCTION IF EXISTS LoadPendingCDPaymentDetails();
+CREATE OR REPLACE FUNCTION LoadPendingCDPaymentDetails() RETURNS TABLE (CDInvoiceID integer, PaymentID integer, Amount numeric, ClientID integer,
+  ClientName varchar, ClientCode varchar, InvoiceNumber varchar, ExpenseGLAccountID integer)
+LANGUAGE sql STABLE AS $$
+  SELECT ci.CDInvoiceID, ci.PaymentID, ci.Amount, ci.ClientID, cl.ClientName, cl.ClientCode, ci.InvoiceNumber, c.PaymentGLAccountID
+  FROM CDInvoiceItems ci JOIN CDInvoices c ON c.ID = ci.CDInvoiceID LEFT JOIN Clients cl ON cl.ClientID = ci.ClientID
+  WHERE NOT ci.IsDeleted AND NOT c.IsDeleted AND NOT coalesce(c.Paid, false) ORDER BY ci.CDInvoiceID, ci.ID
+$$;
 
--- frmCDPaymentViewer: "EXEC [LoadAllCDPaymentsAP] <all dates>, <start>, <end>, <UserID>" -> the payments in the range.
+-- frmCDPaymentViewer: "EXEC [LoadAllCDPaymentsAP] <all dates>, <start>, <end>, <UserID>" -> the disbursing checks (the management
+-- company's payments, ClientID -1) in the range.
 CREATE OR REPLACE FUNCTION LoadAllCDPaymentsAP(AllDates integer, StartDate timestamp, EndDate timestamp, UserID integer) RETURNS SETOF APPaymentRow
 LANGUAGE sql STABLE AS $$
-  SELECT * FROM ap_paymentrows(NULL, NULL) p WHERE coalesce($1, 0) <> 0 OR p.PaymentDate BETWEEN $2 AND $3 ORDER BY p.PaymentDate DESC, p.PaymentID DESC
+  SELECT * FROM ap_paymentrows(NULL, NULL) p WHERE p.ClientID = -1 AND (coalesce($1, 0) <> 0 OR p.PaymentDate BETWEEN $2 AND $3)
+  ORDER BY p.PaymentDate DESC, p.PaymentID DESC
 $$;
 
 -- frmCentralDisbursing, 060: "[SaveCDPaymentLink]" @ID, @CDPaymentID, @OriginalPaymentID, @IsDeleted, @UserID
@@ -1477,14 +1510,14 @@ BEGIN
   RETURN QUERY SELECT id_;
 END $$;
 
--- frmCentralDisbursing: "[UpdateCDInvoice]" @CDInvoiceID, @UserID: the disbursing invoice is paid (ready to pay, posted).
+-- frmCentralDisbursing: "[UpdateCDInvoice]" @CDInvoiceID, @UserID: the transfer (CDInvoices) is paid by its disbursing check.
 CREATE OR REPLACE FUNCTION UpdateCDInvoice(CDInvoiceID integer, UserID integer) RETURNS void
-LANGUAGE sql AS $$ UPDATE Invoices SET ReadyToPay = true, ReadyToPayDate = coalesce(ReadyToPayDate, LOCALTIMESTAMP), ModifiedBy = $2, LastModified = LOCALTIMESTAMP WHERE InvoiceID = $1 $$;
+LANGUAGE sql AS $$ UPDATE CDInvoices SET Paid = true WHERE ID = $1 $$;
 
 -- frmCentralDisbursing: "[RollBackCDInvoice]" @CDInvoiceID, @UserID: a disbursing invoice that failed is voided with its links.
 CREATE OR REPLACE FUNCTION RollBackCDInvoice(CDInvoiceID integer, UserID integer) RETURNS void
 LANGUAGE sql AS $$
-  UPDATE Invoices SET Voided = true, VoidDate = LOCALTIMESTAMP, ModifiedBy = $2, LastModified = LOCALTIMESTAMP WHERE InvoiceID = $1;
+  UPDATE CDInvoices SET IsDeleted = true WHERE ID = $1;
   UPDATE CDPaymentLinks SET IsDeleted = true WHERE CDInvoiceID = $1;
 $$;
 
@@ -1570,14 +1603,14 @@ CREATE OR REPLACE FUNCTION LoadProcessStagesFromProcessID(ProcessID integer) RET
 LANGUAGE sql STABLE AS $$ SELECT s.* FROM ProcessStages s WHERE s.ProcessID = $1 AND NOT s.IsDeleted ORDER BY s.ApprovalOrder, s.StageID $$;
 CREATE OR REPLACE FUNCTION LoadProcessStageFromID(StageID integer) RETURNS SETOF ProcessStages
 LANGUAGE sql STABLE AS $$ SELECT s.* FROM ProcessStages s WHERE s.StageID = $1 $$;
--- 060: "[SaveProcessStage]" with the stage's values -> NewID.
+-- 060: "[SaveProcessStage]" with the stage's values -> NewID; a stage saved with no name keeps an empty one (APWorkFlowStage reads a string).
 CREATE OR REPLACE FUNCTION SaveProcessStage(StageID integer, ProcessID integer, StageName text, StageType smallint, IsRestricted boolean, ApprovalCount smallint,
   ApprovalOrder smallint, RequirePrevious boolean, Active boolean, IsDeleted boolean, UserID integer) RETURNS TABLE (NewID integer)
 LANGUAGE plpgsql AS $$
 DECLARE id_ integer := $1;
 BEGIN
   IF coalesce(id_, 0) <= 0 THEN INSERT INTO ProcessStages (ProcessID) VALUES ($2) RETURNING ProcessStages.StageID INTO id_; END IF;
-  UPDATE ProcessStages s SET ProcessID = $2, StageName = $3, StageType = coalesce($4, 0), IsRestricted = coalesce($5, false), ApprovalCount = coalesce($6, 0),
+  UPDATE ProcessStages s SET ProcessID = $2, StageName = coalesce($3, ''), StageType = coalesce($4, 0), IsRestricted = coalesce($5, false), ApprovalCount = coalesce($6, 0),
     ApprovalOrder = coalesce($7, 0), RequirePrevious = coalesce($8, false), Active = coalesce($9, true), IsDeleted = coalesce($10, false) WHERE s.StageID = id_;
   RETURN QUERY SELECT id_;
 END $$;
