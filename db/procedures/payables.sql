@@ -1072,7 +1072,7 @@ $$;
 -- frmInvoiceViewer: the invoices with the viewer's extra columns (status, creator, insurance hold, what remains to pay).
 DROP VIEW IF EXISTS APInvoiceViewerRow CASCADE;
 CREATE VIEW APInvoiceViewerRow AS
-  SELECT r.*, r.Amount AS InvoiceAmount, r.PaymentTypeID AS PaymentType, ''::text AS StatusString, false AS Selected, r.PaymentGLAccountID AS BankAccountID,
+  SELECT r.*, r.Amount AS InvoiceAmount, r.PaymentTypeID AS PaymentType, ''::text AS StatusString, r.PaymentGLAccountID AS BankAccountID,
     CASE WHEN r.Voided THEN 11 WHEN r.AmountPaid > r.Amount THEN 14 WHEN r.AmountPaid > 0 AND r.AmountPaid = r.Amount THEN 13 WHEN r.AmountPaid > 0 THEN 12
          WHEN r.Rejected THEN 10 WHEN r.OnHold THEN 4 WHEN r.ReadyToPay THEN 9 WHEN r.BoardApproved THEN 8 WHEN r.MgrApproved THEN 7 WHEN r.APApproved THEN 6
          WHEN r.APPosted THEN 5 WHEN r.Validated THEN 3 WHEN r.Received THEN 2 ELSE 1 END AS Status,

@@ -114,13 +114,17 @@ Public Class Issue30EnumJobTests
                         host.Show()
                         GetType(Caliber.frmMain).GetProperty("mAdmin", Any).SetValue(Caliber.Globals.fMain, tv.uAdmin)
                         tv.LoadControl()
-                        ' The rental client's node, found by its text once the tree's load has put it there.
+                        ' The rental client's node, found by its text once the tree's load has put it there, opening the
+                        ' branches (their children load as they open) as a user does until it shows.
                         Dim tree = Field(Of DevExpress.XtraTreeList.TreeList)(tv, "tvMain"), rental As TreeListNode = Nothing
                         Dim until As Date = Now.AddSeconds(30)
                         Do While rental Is Nothing AndAlso Now < until
                             Application.DoEvents()
-                            rental = tree.GetNodeList().Cast(Of TreeListNode)().FirstOrDefault(Function(n) tree.Columns.Cast(Of DevExpress.XtraTreeList.Columns.TreeListColumn)().Any(Function(k) n.GetDisplayText(k) = "Harbor View Rentals"))
+                            Dim nodes = tree.GetNodeList().Cast(Of TreeListNode)().ToList()
+                            rental = nodes.FirstOrDefault(Function(n) tree.Columns.Cast(Of DevExpress.XtraTreeList.Columns.TreeListColumn)().Any(Function(k) n.GetDisplayText(k) = "Harbor View Rentals"))
+                            If rental Is Nothing Then nodes.Where(Function(n) n.HasChildren AndAlso Not n.Expanded).ToList().ForEach(Sub(n) n.Expanded = True)
                         Loop
+                        Assert.NotNull(rental)
                         rental.Expanded = True
                         tree.FocusedNode = rental.Nodes.Cast(Of TreeListNode)().First(Function(n) TypeOf n.Tag Is Common_Objects.Group)
                         Dim dashboard = Assert.IsType(Of Caliber.ucRentalGrp)(Caliber.Globals.gCore.CurrentDashboard)

@@ -6,6 +6,8 @@ Imports Xunit
 ' deposit slips on (the Deposits Viewer then shows); the sample's open deposit (Ana Silva 250, Tom Reed 180), opened
 ' from the viewer's list, is closed with Make Deposit (Close), which asks for the date and offers the slip; the print
 ' dialog's OK prints it to the default printer.
+' With the stand-in services up (a printer among them), a run of its own (.ci/test: the trait Needs=services).
+<Trait("Needs", "services")>
 Public Class Issue40DepositSlipTests
     Implements IClassFixture(Of LocalDatabase), IClassFixture(Of StandInServices)
 

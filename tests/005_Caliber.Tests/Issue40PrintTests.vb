@@ -87,6 +87,8 @@ Public Class StandInServices
     End Sub
 End Class
 
+' With the stand-in services up (a printer among them), a run of its own (.ci/test: the trait Needs=services).
+<Trait("Needs", "services")>
 Public Class Issue40PrintTests
     Implements IClassFixture(Of LocalDatabase), IClassFixture(Of StandInServices)
 

@@ -3,6 +3,8 @@ Imports System.Windows.Forms
 Imports Xunit
 
 ' E-mail jobs of issue 47 (point 6) on the sample book, behind the edition check as the other tests here.
+' With the stand-in services up (a printer among them), a run of its own (.ci/test: the trait Needs=services).
+<Trait("Needs", "services")>
 Public Class Issue47MailTests
     Implements IClassFixture(Of LocalDatabase), IClassFixture(Of StandInServices)
 
