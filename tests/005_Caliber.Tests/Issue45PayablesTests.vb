@@ -19,12 +19,6 @@ Public Class Issue45PayablesTests
         Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
     End Sub
 
-    Private Function Fill(sql As String) As DataTable
-        Dim ds As New DataSet, er As String = ""
-        Assert.True(mDB.Data.SelectFill(sql, "T", ds, er), er)
-        Return ds.Tables("T")
-    End Function
-
     ' Pumps the window's messages until the condition holds (at most 30 s): the forms load on BackgroundWorkers.
     Private Shared Sub WaitFor(condition As Func(Of Boolean))
         Dim giveUp = Date.Now.AddSeconds(30)
@@ -36,7 +30,11 @@ Public Class Issue45PayablesTests
         For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToArray()
             Dim ok = f.Controls.Find("btnSave", True).Concat(f.Controls.Find("btnSelect", True)).OfType(Of Button)().FirstOrDefault()
             If ok Is Nothing Then ok = f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Visible AndAlso (b.Text = "OK" OrElse b.Text = "&OK" OrElse b.Text = "&Yes"))
-            If ok IsNot Nothing Then ok.PerformClick()
+            If ok IsNot Nothing Then
+                ok.PerformClick()
+            ElseIf f.AcceptButton IsNot Nothing Then
+                f.AcceptButton.PerformClick()
+            End If
         Next
     End Sub
 
@@ -55,7 +53,7 @@ Public Class Issue45PayablesTests
                         WaitFor(Function() vendors.Properties.DataSource IsNot Nothing AndAlso banks.Items.Count > 0)
                         Dim listed = CType(vendors.Properties.DataSource, IEnumerable).Cast(Of APClasses.InvoiceEntry.Vendor)()
                         Assert.Equal({"Bright Spark Electric|0:0", "Greenway Landscaping|0:0"}, listed.Where(Function(v) v.Id <= 2).Select(Function(v) v.ShortName & "|" & v.PaymentTypesTerms).OrderBy(Function(x) x).ToArray())
-                        Assert.Equal({"1000 - Operating Cash", "1010 - Reserve Cash"}, banks.Items.Cast(Of Common_Objects.ListItem)().Select(Function(i) i.Text).ToArray())
+                        Assert.Equal({"1000 - Operating Cash", "1010 - Reserve Cash", "1020 - Money Market"}, banks.Items.Cast(Of Common_Objects.ListItem)().Select(Function(i) i.Text).ToArray())
                         vendors.EditValue = 1
                         Dim methods = CType(f.GetType().GetProperty("cboPaymentMethods", Any).GetValue(f), ControlsLib.BMComboBox)
                         WaitFor(Function() methods.Text <> "")
@@ -87,8 +85,8 @@ Public Class Issue45PayablesTests
                         GetType(Caliber.frmRecurringInvoices).GetMethod("btnGenerateInvoices_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
                     End Using
                 End Sub)
-        Dim made = Fill("SELECT i.Amount, (SELECT count(*) FROM InvoiceLineItems l WHERE l.InvoiceID = i.InvoiceID) AS Lines FROM Invoices i " &
-                        "WHERE i.PayeeID = 2 AND i.ClientID = 1 AND i.InvoiceID > " & inv.InvoiceID)
+        Dim made = mDB.Read("SELECT i.Amount, (SELECT count(*) FROM InvoiceLineItems l WHERE l.InvoiceID = i.InvoiceID) AS Lines FROM Invoices i " &
+                            "WHERE i.PayeeID = 2 AND i.ClientID = 1 AND i.InvoiceID > ?", inv.InvoiceID)
         Assert.Equal({"125|2"}, made.Rows.Cast(Of DataRow)().Select(Function(r) CDec(r(0)).ToString("0") & "|" & r(1)).ToArray())
     End Sub
 
