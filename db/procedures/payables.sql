@@ -1069,18 +1069,26 @@ $$;
 
 -- ===== The invoice viewer, the entry form's lists, check printing =====
 
--- frmInvoiceViewer: the invoices with the viewer's extra columns (status, creator, insurance hold, what remains to pay).
+-- frmInvoiceViewer: the invoices with the viewer's extra columns (status, creator, what remains to pay); the columns the viewer
+-- adds itself (Selected, StatusString, Amount, BankBalance, InsurancePaymentHold, PaymentType, CreatedByName) it fills from these.
 DROP VIEW IF EXISTS APInvoiceViewerRow CASCADE;
 CREATE VIEW APInvoiceViewerRow AS
-  SELECT r.*, r.Amount AS InvoiceAmount, r.PaymentTypeID AS PaymentType, ''::text AS StatusString, r.PaymentGLAccountID AS BankAccountID,
+  SELECT r.InvoiceID, r.ClientID, r.ClientName, r.PayeeType, r.PayeeID, r.PayeeName, r.InvoiceNumber, r.PONumber,
+    r.AcctTermID, r.PaymentTypeID, r.ManualCheckNumber, r.ManualPaymentDate, r.CombinePayments, r.PaymentGLAccountID,
+    r.PaymentCCID, r.VendorNotes, r.InvoiceDate, r.DueDate, r.DateCreated, r.LastModified, r.Received,
+    r.ReceivedDate, r.Validated, r.ValidatedDate, r.OnHold, r.OnHoldDate, r.APApproved, r.APApprovedDate,
+    r.MgrApproved, r.MgrApprovedDate, r.BoardApproved, r.BoardApprovedDate, r.ReadyToPay, r.ReadyToPayDate,
+    r.Rejected, r.RejectedDate, r.RejectedBy, r.RejectedByName, r.RejectedReason, r.APPosted, r.APBasis,
+    r.PostingDate, r.Voided, r.VoidDate, r.VoidGLTransactionID, r.ChangeInvoiceID, r.Refund, r.Recurring,
+    r.UsePrevAmounts, r.RecInvCategoryID, r.SchFrequency, r.SchStartDate, r.SchEndType, r.SchEndDate,
+    r.RecurringDescription, r.APGLAccountID, r.RentalRemit, r.GLTransactionID, r.PaymentDate, r.PaymentCheckNumber,
+    r.PaymentAmount, r.RefNum, r.AmountPaid, r.RemainingAmount, r.RejectedByRefType,
+    r.Amount AS InvoiceAmount, r.PaymentGLAccountID AS BankAccountID,
     CASE WHEN r.Voided THEN 11 WHEN r.AmountPaid > r.Amount THEN 14 WHEN r.AmountPaid > 0 AND r.AmountPaid = r.Amount THEN 13 WHEN r.AmountPaid > 0 THEN 12
          WHEN r.Rejected THEN 10 WHEN r.OnHold THEN 4 WHEN r.ReadyToPay THEN 9 WHEN r.BoardApproved THEN 8 WHEN r.MgrApproved THEN 7 WHEN r.APApproved THEN 6
          WHEN r.APPosted THEN 5 WHEN r.Validated THEN 3 WHEN r.Received THEN 2 ELSE 1 END AS Status,
-    trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')) AS CreatedByName,
     CASE WHEN r.BoardApproved THEN 1 ELSE 0 END AS BoardApproval, CASE WHEN r.MgrApproved THEN 1 ELSE 0 END AS MgrApproval,
     coalesce(v.InsuranceExempt, false) AS InsuranceExempt, vi.InsuranceID, vi.ExpirationDate, coalesce(vi.HoldPaymentsOnExpiration, false) AS HoldPaymentsOnExpiration,
-    (coalesce(vi.HoldPaymentsOnExpiration, false) AND vi.ExpirationDate < LOCALTIMESTAMP AND NOT coalesce(v.InsuranceExempt, false)) AS InsurancePaymentHold,
-    coalesce((SELECT sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END) FROM GeneralLedger g WHERE g.AccountID = r.PaymentGLAccountID AND NOT g.IsDeleted), 0) AS BankBalance,
     NULL::varchar AS CheckPayeeName, trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')) AS CreatedBy, NULL::text AS PaymentProviderStatus, NULL::timestamp AS ProviderStatusDate,
     r.RemainingAmount AS RemainingBalance
   FROM ap_invoicerows(NULL) r

@@ -114,6 +114,9 @@ Public Class Issue30EnumJobTests
                         host.Show()
                         GetType(Caliber.frmMain).GetProperty("mAdmin", Any).SetValue(Caliber.Globals.fMain, tv.uAdmin)
                         tv.LoadControl()
+                        ' The sample associations are inactive: the tree shows them after Show Inactive Clients.
+                        Dim toggle As Object = Field(Of Object)(tv, "tsbShowHideInactiveClients")
+                        If CStr(toggle.Caption) = "Show Inactive Clients" Then toggle.PerformClick()
                         ' The rental client's node, found by its text once the tree's load has put it there, opening the
                         ' branches (their children load as they open) as a user does until it shows.
                         Dim tree = Field(Of DevExpress.XtraTreeList.TreeList)(tv, "tvMain"), rental As TreeListNode = Nothing

@@ -15,10 +15,12 @@ Public Class Issue32ReceivablesTests
         Caliber.Globals.DT = mDB.Data
         Common_Objects.Globals.DT = mDB.Data
         DataImport.Globals.DT = mDB.Data
-        ' The delinquency classes open the connection the program saved (the login form saves it).
-        Dim er As String = ""
+        ' The delinquency classes open the connection the program saved (the login form saves it) when they first load.
+        Dim er As String = "", oldHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "receivables-" & Guid.NewGuid().ToString("N"))).FullName)
         Assert.True(New CaliberData.ConnectionSettings With {.ConnectionString = mDB.Data.ConnectionString, .ConnectionType = AlmeVo.Enums.ConnectionTypes.DirectOnly}.Save(er), er)
+        Dim first As New Delinquency.InterestProcess(0)
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", oldHome)
         SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
         Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
         Caliber.Globals.gDepositSettings = New Common_Objects.DepositSettings()
