@@ -20,5 +20,5 @@ run_sql() { if [ "$(id -u)" = 0 ]; then runuser -u postgres -- "$bin/psql" "${ps
 [ "${1:-}" = sample ] && run_sql <<<"DROP SCHEMA public CASCADE; CREATE SCHEMA public;"
 for f in "${files[@]}"; do run_sql <"$f"; done
 { echo "DROP TABLE IF EXISTS DeclaredColumnNames; CREATE TABLE DeclaredColumnNames (Names text[]);"
-  perl -0777 -n "$here/declared-names.pl" "$here/schema.sql" "$here"/procedures/*.sql; } | run_sql
+  LC_ALL=C perl -0777 -n "$here/declared-names.pl" "$here/schema.sql" "$here"/procedures/*.sql; } | run_sql
 echo "$line"
