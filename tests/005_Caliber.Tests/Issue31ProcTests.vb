@@ -92,52 +92,41 @@ Public Class Issue31ProcTests
         Assert.Equal(Today, CDate(posted("PostingDate")).Date)
     End Sub
 
-    ' Violation viewer in bulk print mode, Run Bulk Print on a violation whose notice the user queued (its manual action): the options
+    ' Violation viewer in bulk print mode, Run Bulk Print on two violations whose courtesy letter waits: the options
     ' dialog takes the batch print overrides, and its Continue keeps the options the viewer prints with.
     <Fact>
     Public Sub ViolationBulkPrint_TakesTheOverridesAndKeepsTheOptions()
         Dim er As String = "", showBatch As Boolean = True
-        Assert.True(mDB.Data.ExecuteSQL("INSERT INTO Settings (SettingName, SettingValue) VALUES ('OverrideViolationBulkPrint', '1'), ('ViolationBulkPrintBatchMax', '12')", er), er)
+        Assert.True(mDB.Data.ExecuteSQL("INSERT INTO Settings (SettingName, SettingValue) VALUES ('OverrideViolationBulkPrint', '1'), ('ViolationBulkPrintBatchMax', '12');" &
+            "UPDATE Violations SET Status = 0 WHERE ViolationNumber = 'V-2002';" &
+            "INSERT INTO ViolationActions (ViolationID, ActionType, Action, TemplateID, TemplateName, ActionDate, Author, Printed) SELECT v.ViolationID, 0, 'Courtesy letter', t.TemplateID, t.Name, LOCALTIMESTAMP, 'Maria Lopez', false " &
+            "FROM Violations v, Templates t WHERE v.ViolationNumber IN ('V-2001', 'V-2002') AND t.Name = 'Fence Violation Notice'", er), er)
         Caliber.Globals.gUserSettingsPath = IO.Path.Combine(IO.Path.GetTempPath(), "issue31-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
         IO.Directory.CreateDirectory(Caliber.Globals.gUserSettingsPath)
         AlmeVo.Globals.gUserSettingsPath = Caliber.Globals.gUserSettingsPath ' the viewer's own settings (vset.bin) start unsaved too
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
-        Caliber.Globals.gCore.LoadStubs() ' the portfolio's objects and the company, as the program loads them at its start
-        Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
         Sta.Run(Sub()
                     Caliber.Globals.fMain = New Caliber.frmMain()
                     Using tv As New Caliber.frmDXMainTreeView(), host As New Form(), closer As New Timer With {.Interval = 300, .Enabled = True},
                           v As New Caliber.frmDXViolationViewer()
                         AddHandler closer.Tick, Sub()
-                                                    ' The manual action: send the fence notice (its letter not now).
-                                                    For Each a In Application.OpenForms.OfType(Of Caliber.frmAction)().Where(Function(d) d.Visible AndAlso d.Tag Is Nothing).ToArray()
-                                                        a.Tag = "answered"
-                                                        a.chkSendLetter.Checked = True
-                                                        a.cboTemplates.SelectedItem = a.cboTemplates.Items.Cast(Of Common_Objects.Template)().First(Function(t) t.Name = "Fence Violation Notice")
-                                                        a.BeginInvoke(New Action(AddressOf a.btnSave.PerformClick))
-                                                    Next
                                                     For Each d In Application.OpenForms.OfType(Of Caliber.frmBulkPrintFilter)().ToArray()
                                                         showBatch = Field(Of Boolean)(d, "bShowPrintBatch")
                                                         GetType(Caliber.frmBulkPrintFilter).GetMethod("btnContinue_Click", Any).Invoke(d, {Nothing, EventArgs.Empty})
                                                     Next
-                                                    Application.OpenForms.Cast(Of Form)().Where(Function(f) (f.Modal AndAlso TypeOf f IsNot Caliber.frmAction) OrElse TypeOf f Is Common_Objects.frmStatus).ToList().ForEach(Sub(f) f.Close())
+                                                    Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal OrElse TypeOf f Is Common_Objects.frmStatus).ToList().ForEach(Sub(f) f.Close())
                                                 End Sub
                         tv.uAdmin = New Caliber.ucAdmin() With {.fTV = tv}
                         GetType(Caliber.frmMain).GetProperty("mAdmin", Any).SetValue(Caliber.Globals.fMain, tv.uAdmin)
                         host.Controls.Add(v)
                         host.Show()
                         Field(Of DevExpress.XtraBars.BarItem)(v, "tsbReload").PerformClick()
-                        Dim gv = Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(v, "gvMain")
-                        ' V-2001 opened from the viewer: its next action "[Manual Action]" queues the fence notice to print.
-                        gv.SelectRow(Enumerable.Range(0, gv.RowCount).Single(Function(i) CStr(gv.GetDataRow(i)("ViolationNumber")) = "V-2001"))
-                        Field(Of DevExpress.XtraBars.BarItem)(v, "tsbEdit").PerformClick()
-                        Using fv = Application.OpenForms.OfType(Of Caliber.frmViolation)().Single()
-                            Field(Of ControlsLib.BMComboBox)(fv, "cboNextActions").SelectedItem = "[Manual Action]"
-                        End Using
-                        Field(Of DevExpress.XtraBars.BarItem)(v, "tsbReload").PerformClick()
                         Field(Of DevExpress.XtraBars.BarItem)(v, "tsbBulkPrint").PerformClick()
                         Assert.True(v.vs.BulkPrintMode)
-                        Enumerable.Range(0, gv.RowCount).Select(Function(i) gv.GetDataRow(i)).Single(Function(x) CStr(x("ViolationNumber")) = "V-2001")("colPrint") = True
+                        Dim gv = Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(v, "gvMain")
+                        For Each r In Enumerable.Range(0, gv.RowCount).Select(Function(i) gv.GetDataRow(i)).Where(Function(x) {"V-2001", "V-2002"}.Contains(CStr(x("ViolationNumber"))))
+                            r("colPrint") = True
+                        Next
                         Field(Of DevExpress.XtraBars.BarItem)(v, "tsbRunBulkPrint").PerformClick()
                         Assert.False(showBatch)
                         Assert.Equal(12, Field(Of Integer)(v, "mMaxPrintJobItemCount"))
