@@ -1257,6 +1257,14 @@ RETURNS integer LANGUAGE sql AS $$
   SELECT 0;
 $$;
 
+-- AlertEngine (a refund or reversal alert of the entry): "[DeleteRefundReversalNotificationLinks]" (@ARTransactionID, @Type) -> once
+-- the alert's users are subscribed, the entry's links of that request type are done with and are deleted.
+CREATE OR REPLACE FUNCTION DeleteRefundReversalNotificationLinks(p_ARTransactionID integer, p_Type integer)
+RETURNS integer LANGUAGE sql AS $$
+  DELETE FROM RefundReversalNotificationLinks l WHERE l.ARTransactionID = p_ARTransactionID AND l.Type = COALESCE(p_Type, 0);
+  SELECT 0;
+$$;
+
 -- ===================================================================== billing preview, bulk load (bill-ledger)
 -- BillingRecordTransactionLoader (frmBillingPreviewDX with the setting BillingPreview.UseBulkLoad = true): one call per
 -- procedure for all the checked billing records. Each takes table inputs only; tables of one column arrive as arrays,

@@ -1027,6 +1027,30 @@ LANGUAGE sql STABLE AS $$
   GROUP BY c.ClientID, c.ClientName ORDER BY c.ClientName
 $$;
 
+-- ReportDataGen.GetLetterCounts (the Corporate Accounting Letters Report): per client, the letters printed in the range. Each letter
+-- the print engine saves is a row of PrintedDocuments (SaveDocToArchive: RefType the print job's kind, RefID its item): violations (5),
+-- work orders (6), delinquencies (47; 415 and 419 from the delinquency batch print), architectural requests (53, 78, 439) and
+-- miscellaneous letters (312, whose client is the one of the homeowner (24) or client contact (25) it went to).
+CREATE OR REPLACE FUNCTION MCB_LettersReport(StartDate timestamp, EndDate timestamp)
+RETURNS TABLE (ClientID integer, ClientName varchar, ViolationLetterCount integer, ProblemLetterCount integer, DelinquencyLetterCount integer,
+  MiscellaneousLetterCount integer, ArchitecturalLetterCount integer)
+LANGUAGE sql STABLE AS $$
+  WITH d AS (SELECT * FROM PrintedDocuments d WHERE NOT d.IsDeleted
+               AND coalesce(d.DatePrinted, d.DateCreated) >= date_trunc('day', $1) AND coalesce(d.DatePrinted, d.DateCreated) < date_trunc('day', $2) + interval '1 day'),
+  l AS (SELECT d.PDocID, v.ClientID, 'V' AS Kind FROM d JOIN Violations v ON v.ViolationID = d.RefID WHERE d.RefType = 5
+        UNION ALL SELECT d.PDocID, p.ClientID, 'P' FROM d JOIN MaintenanceProblems p ON p.ProblemID = d.RefID WHERE d.RefType = 6
+        UNION ALL SELECT d.PDocID, q.ClientID, 'D' FROM d JOIN Delinquencies q ON q.DelinquencyID = d.RefID WHERE d.RefType IN (47, 415, 419)
+        UNION ALL SELECT d.PDocID, a.ClientID, 'A' FROM d JOIN ArchitecturalItems a ON a.ArchitecturalID = d.RefID WHERE d.RefType IN (53, 78, 439)
+        UNION SELECT d.PDocID, ua.ClientID, 'M' FROM d JOIN LinkContactToUnitAccount k ON k.ContactID = d.RecipientID AND NOT coalesce(k.IsDeleted, false)
+          JOIN UnitAccounts ua ON ua.UnitAccountID = k.UnitAccountID WHERE d.RefType = 312 AND d.RecipientType = 24
+        UNION SELECT d.PDocID, cc.ClientID, 'M' FROM d JOIN ClientContacts cc ON cc.ClientContactID = d.RecipientID WHERE d.RefType = 312 AND d.RecipientType = 25)
+  SELECT c.ClientID, c.ClientName::varchar, (count(*) FILTER (WHERE l.Kind = 'V'))::integer, (count(*) FILTER (WHERE l.Kind = 'P'))::integer,
+         (count(*) FILTER (WHERE l.Kind = 'D'))::integer, (count(*) FILTER (WHERE l.Kind = 'M'))::integer, (count(*) FILTER (WHERE l.Kind = 'A'))::integer
+  FROM l JOIN Clients c ON c.ClientID = l.ClientID
+  WHERE NOT c.IsDeleted
+  GROUP BY c.ClientID, c.ClientName ORDER BY c.ClientName
+$$;
+
 -- ReportDataGen.GetMgmtFeeCounts: per client, the management fees billed to it (invoice lines of billing runs
 -- under billing records of a management-fee billing type) on invoices dated in the range.
 CREATE OR REPLACE FUNCTION MCB_RPT_LoadMgmtFeeData(StartDate timestamp, EndDate timestamp)
