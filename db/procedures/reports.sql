@@ -3007,20 +3007,28 @@ $$;
 
 -- ===== Letters, escrow documents, exceptions and billing checks =====
 
--- LettersReport: "EXEC GetLettersForClientAndDateRange <ClientID>, <StartDate>, <EndDate>" -> the documents printed in the period for
--- the client's accounts (RefType 13) and homes (RefType 3), with their template, recipient and home.
+-- LettersReport: "EXEC GetLettersForClientAndDateRange <ClientID>, <StartDate>, <EndDate>" -> the letters printed in the period
+-- (PrintedDocuments: RefType is the print job's kind, RecipientID/Type whom it went to) for the client's homes (-1: every
+-- client), with their kind as the report names it, template, recipient and home. A violation's or delinquency's letter
+-- belongs to its account; any other to the recipient owner's account at the client.
 CREATE OR REPLACE FUNCTION GetLettersForClientAndDateRange(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp)
 RETURNS TABLE (ClientID integer, ClientName varchar, LetterDate timestamp, Letter varchar, LetterType varchar, Recipient varchar, Owner varchar,
   AccountNumber varchar, LotNumber integer, UnitNumber varchar, Address1 varchar, Address2 varchar, AdditionalInfo varchar)
 LANGUAGE sql STABLE AS $$
-  SELECT r.ClientID, r.ClientName::varchar, coalesce(d.DatePrinted, d.DateCreated), t.Name::varchar,
-         (CASE WHEN coalesce(d.IsReprint, false) THEN 'Reprint' ELSE 'Letter' END)::varchar,
-         coalesce((SELECT c.DisplayName FROM Contacts c WHERE c.ContactID = d.RecipientID), r.DisplayName)::varchar, r.DisplayName::varchar,
+  WITH d AS (SELECT d.*, (CASE WHEN d.RefType = 5 THEN 'Violation' WHEN d.RefType = 6 THEN 'WorkOrder' WHEN d.RefType IN (47, 415, 419) THEN 'Delinquency'
+                               WHEN d.RefType IN (53, 78, 439) THEN 'Architectural' WHEN d.RefType = 312 THEN 'Miscellaneous' WHEN d.RefType = 89 THEN 'Statement' END)::varchar AS Kind,
+                         (CASE WHEN d.RefType = 5 THEN (SELECT v.UnitAccountID FROM Violations v WHERE v.ViolationID = d.RefID)
+                               WHEN d.RefType IN (47, 415, 419) THEN (SELECT q.UnitAccountID FROM Delinquencies q WHERE q.DelinquencyID = d.RefID) END) AS ItemAccountID
+             FROM PrintedDocuments d WHERE NOT coalesce(d.IsDeleted, false) AND coalesce(d.DatePrinted, d.DateCreated) >= date_trunc('day', $2)
+               AND coalesce(d.DatePrinted, d.DateCreated) < date_trunc('day', $3) + interval '1 day')
+  SELECT r.ClientID, r.ClientName::varchar, coalesce(d.DatePrinted, d.DateCreated), t.Name::varchar, d.Kind,
+         coalesce((SELECT c.DisplayName FROM Contacts c WHERE c.ContactID = d.RecipientID AND d.RecipientType = 24), r.DisplayName)::varchar, r.DisplayName::varchar,
          r.AccountNumber::varchar, r.LotNumber, r.UnitNumber::varchar, r.Address1::varchar, r.Address2::varchar,
          (CASE WHEN coalesce(d.IsPDF, false) THEN 'PDF' END)::varchar
-  FROM PrintedDocuments d JOIN rpt_homeowner_rows r ON (d.RefType = 13 AND r.UnitAccountID = d.RefID) OR (d.RefType = 3 AND r.UnitID = d.RefID AND r.IsCurrent)
+  FROM d JOIN rpt_homeowner_rows r ON r.UnitAccountID = d.ItemAccountID
+      OR (d.ItemAccountID IS NULL AND d.RecipientType = 24 AND r.UnitAccountID IN (SELECT k.UnitAccountID FROM LinkContactToUnitAccount k WHERE k.ContactID = d.RecipientID AND NOT coalesce(k.IsDeleted, false)))
     LEFT JOIN Templates t ON t.TemplateID = d.TemplateID
-  WHERE r.ClientID = $1 AND NOT coalesce(d.IsDeleted, false) AND coalesce(d.DatePrinted, d.DateCreated) BETWEEN $2 AND $3
+  WHERE d.Kind IS NOT NULL AND ($1 = -1 OR r.ClientID = $1)
   ORDER BY 3, r.LotNumber, r.UnitNumber
 $$;
 

@@ -8,7 +8,11 @@ Public Class Issue31SendLetterTests
 
     Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
 
+    Private ReadOnly mDB As LocalDatabase
+
     Public Sub New(db As LocalDatabase)
+        mDB = db
+        Reports.Globals.DT = db.Data
         Caliber.Globals.DT = db.Data
         Common_Objects.Globals.DT = db.Data
         GetType(CaliberPrinting.PrintEngine).Assembly.GetType("CaliberPrinting.Globals").GetProperty("DT").SetValue(Nothing, db.Data)
@@ -21,6 +25,23 @@ Public Class Issue31SendLetterTests
     ' the owner's letter is written as a PDF that holds her own text.
     <Fact>
     Public Sub SendLetter_WritesTheOwnersLetterAsPdf()
+        Assert.Contains("(Dear Ana Silva,)", IO.File.ReadAllText(SendWelcomeLetter().FilePathPDF))
+    End Sub
+
+    ' Reports > Letters Report for the client, today (as frmReports_WinForms runs it): the letter sent lists under
+    ' Miscellaneous for the owner's home.
+    <Fact>
+    Public Sub LettersReport_ListsTheLetterSentToTheOwner()
+        SendWelcomeLetter()
+        Dim cp As New CaliberData.ConnectionParameters(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, SharedObjects.Globals.gUsr)
+        Dim report As New Reports.LettersReport(cp, 1, "Willow Creek HOA", True, True, True, True, True, True, True, True, True, Today, Today)
+        Dim er As String = ""
+        Assert.True(report.RunReport(er), er)
+        Assert.Matches("(?s)>Miscellaneous<.*>Welcome Letter<.*>Ana Silva<.*>WCH-0002<", report.mHTML)
+    End Sub
+
+    Private Function SendWelcomeLetter() As Object
+        Dim doc As Object = Nothing
         Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(New Common_Objects.Client(Caliber.Globals.DT.ConnectionString, Caliber.Globals.DT.URL, Caliber.Globals.DT.ConnectionType, 1) With {.ClientID = 1, .Name = "Willow Creek HOA"})
         Caliber.Globals.gCore.CurrentUnit = New Common_Objects.Unit(2)
         Sta.Run(Sub()
@@ -32,10 +53,10 @@ Public Class Issue31SendLetterTests
                         Using letter = Application.OpenForms.OfType(Of frmSendLetter2)().Single()
                             letter.GetType().GetProperty("cboTemplates", Any).GetValue(letter).Text = "Welcome Letter"
                             letter.GetType().GetMethod("btnSend_Click", Any).Invoke(letter, {Nothing, EventArgs.Empty})
-                            Dim doc As Object = CType(letter.GetType().GetProperty("cppe", Any).GetValue(letter).Documents, IEnumerable).Cast(Of Object)().Single()
-                            Assert.Contains("(Dear Ana Silva,)", IO.File.ReadAllText(doc.FilePathPDF))
+                            doc = CType(letter.GetType().GetProperty("cppe", Any).GetValue(letter).Documents, IEnumerable).Cast(Of Object)().Single()
                         End Using
                     End Using
                 End Sub)
-    End Sub
+        Return doc
+    End Function
 End Class
