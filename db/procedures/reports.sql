@@ -1591,8 +1591,7 @@ BEGIN
   IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'rpt_cashstatement_begin') THEN EXECUTE 'CLOSE rpt_cashstatement_begin'; END IF;
   EXECUTE 'DECLARE rpt_cashstatement_entries CURSOR WITH HOLD FOR
     SELECT g.GLID, g.TransactionID, date_trunc(''day'', g.PostingDate) AS PostingDate, g.Description, g.Amount, g.Debit, g.Source,
-           (SELECT p.CheckNumber FROM Payments p WHERE p.GLTransactionID = g.TransactionID AND p.PaymentGLAccountID = g.AccountID LIMIT 1) AS CheckNumber,
-           NULL::varchar AS Used
+           (SELECT p.CheckNumber FROM Payments p WHERE p.GLTransactionID = g.TransactionID AND p.PaymentGLAccountID = g.AccountID LIMIT 1) AS CheckNumber
     FROM GeneralLedger g WHERE g.AccountID = $1 AND NOT COALESCE(g.IsDeleted, false) AND g.PostingDate BETWEEN $2 AND $3
     ORDER BY g.PostingDate, g.GLID' USING p_accountid, p_start, p_end;
   EXECUTE 'DECLARE rpt_cashstatement_begin CURSOR WITH HOLD FOR
@@ -2727,10 +2726,10 @@ LANGUAGE sql STABLE AS $$
 $$;
 
 -- Each account of the client: its balance before the period, the period's charges, payments and adjustments (payments and
--- adjustments as positive amounts) and its balance at the end.
+-- adjustments as positive amounts) and its balance at the end. (The reports add Adj, the net adjustment, themselves.)
 CREATE OR REPLACE FUNCTION rpt_activity_summary(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp, p_TAcctID integer, p_CostCenterID integer)
 RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, DisplayName varchar, IsCurrent boolean, TAcctID integer, SystemTAcctID varchar,
-  PriorBalance numeric, Charges numeric, Payments numeric, ChargeAdjustments numeric, PaymentAdjustments numeric, Adj numeric, Balance numeric)
+  PriorBalance numeric, Charges numeric, Payments numeric, ChargeAdjustments numeric, PaymentAdjustments numeric, Balance numeric)
 LANGUAGE sql STABLE AS $$
   WITH prior AS (
     SELECT t.UnitAccountID, sum(t.Amount) AS Amt FROM ARTransactions t JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID
@@ -2743,7 +2742,7 @@ LANGUAGE sql STABLE AS $$
   SELECT r.UnitAccountID, r.AccountNumber::varchar, r.DisplayName::varchar, r.IsCurrent, coalesce($4, 0),
          (SELECT ta.SystemTAcctID FROM TransactionAccounts ta WHERE ta.TAcctID = $4)::varchar,
          coalesce(p.Amt, 0)::numeric(19,4), coalesce(a.Ch, 0)::numeric(19,4), coalesce(a.Pm, 0)::numeric(19,4),
-         coalesce(a.ChA, 0)::numeric(19,4), coalesce(a.PmA, 0)::numeric(19,4), (coalesce(a.PmA, 0) - coalesce(a.ChA, 0))::numeric(19,4),
+         coalesce(a.ChA, 0)::numeric(19,4), coalesce(a.PmA, 0)::numeric(19,4),
          (coalesce(p.Amt, 0) + coalesce(a.Ch, 0) - coalesce(a.Pm, 0) - coalesce(a.ChA, 0) + coalesce(a.PmA, 0))::numeric(19,4)
   FROM rpt_homeowner_rows r LEFT JOIN prior p ON p.UnitAccountID = r.UnitAccountID LEFT JOIN act a ON a.UnitAccountID = r.UnitAccountID
   WHERE r.ClientID = $1 ORDER BY r.AccountNumber
@@ -2752,13 +2751,13 @@ $$;
 -- HomeOwnerActivityReport: "GetHomeownerActivityReportData" (ClientID, StartDate, EndDate, TAcctID).
 CREATE OR REPLACE FUNCTION GetHomeownerActivityReportData(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp, p_TAcctID integer)
 RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, DisplayName varchar, IsCurrent boolean, TAcctID integer, SystemTAcctID varchar,
-  PriorBalance numeric, Charges numeric, Payments numeric, ChargeAdjustments numeric, PaymentAdjustments numeric, Adj numeric, Balance numeric)
+  PriorBalance numeric, Charges numeric, Payments numeric, ChargeAdjustments numeric, PaymentAdjustments numeric, Balance numeric)
 LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_activity_summary($1, $2, $3, $4, 0) $$;
 
 -- HomeownerActivityReportDetail: "GetHomeownerActivityReportDataDetailSumm" (the same) -> the accounts' summary.
 CREATE OR REPLACE FUNCTION GetHomeownerActivityReportDataDetailSumm(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp, p_TAcctID integer)
 RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, DisplayName varchar, IsCurrent boolean, TAcctID integer, SystemTAcctID varchar,
-  PriorBalance numeric, Charges numeric, Payments numeric, ChargeAdjustments numeric, PaymentAdjustments numeric, Adj numeric, Balance numeric)
+  PriorBalance numeric, Charges numeric, Payments numeric, ChargeAdjustments numeric, PaymentAdjustments numeric, Balance numeric)
 LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_activity_summary($1, $2, $3, $4, 0) $$;
 
 -- HomeownerActivityReportDetail: "GetHomeownerActivityReportDataDetail" (the same) -> the period's transactions with their kind.
@@ -2769,12 +2768,12 @@ LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_activity_detail($1, $2, $3, $4, 0) O
 -- The cost center forms: the same with a cost center (ClientID, StartDate, EndDate, TAcctID, CostCenterID).
 CREATE OR REPLACE FUNCTION RPT_GetHomeownerActivityReportDataCC(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp, p_TAcctID integer, p_CostCenterID integer)
 RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, DisplayName varchar, IsCurrent boolean, TAcctID integer, SystemTAcctID varchar,
-  PriorBalance numeric, Charges numeric, Payments numeric, ChargeAdjustments numeric, PaymentAdjustments numeric, Adj numeric, Balance numeric)
+  PriorBalance numeric, Charges numeric, Payments numeric, ChargeAdjustments numeric, PaymentAdjustments numeric, Balance numeric)
 LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_activity_summary($1, $2, $3, $4, $5) $$;
 
 CREATE OR REPLACE FUNCTION RPT_GetHomeownerActivityReportDataDetailSummCC(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp, p_TAcctID integer, p_CostCenterID integer)
 RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, DisplayName varchar, IsCurrent boolean, TAcctID integer, SystemTAcctID varchar,
-  PriorBalance numeric, Charges numeric, Payments numeric, ChargeAdjustments numeric, PaymentAdjustments numeric, Adj numeric, Balance numeric)
+  PriorBalance numeric, Charges numeric, Payments numeric, ChargeAdjustments numeric, PaymentAdjustments numeric, Balance numeric)
 LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_activity_summary($1, $2, $3, $4, $5) $$;
 
 CREATE OR REPLACE FUNCTION RPT_GetHomeownerActivityReportDataDetailCC(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp, p_TAcctID integer, p_CostCenterID integer)
