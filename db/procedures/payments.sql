@@ -1873,7 +1873,7 @@ RETURNS TABLE (ClientID integer, ClientName varchar, UnitAccountID integer, Acco
                OfficialAddress3 varchar, OfficialCity varchar, OfficialState varchar, OfficialZip varchar, OfficialPhone varchar, OfficialFax varchar, RemitAddress1 varchar,
                RemitAddress2 varchar, RemitCity varchar, RemitState varchar, RemitZip varchar, LockboxType integer, ScanLineType integer, RemoveTAcctExtension boolean,
                CouponSettingID integer, StatementLateDays integer, StatementLateFee numeric(19,4), LateFeePercentage numeric(19,4), TACode varchar, r_DisplayName varchar,
-               r_Entity varchar, Include boolean)
+               r_Entity varchar)
 LANGUAGE sql AS $$
   SELECT ua.ClientID, c.ClientName, ua.UnitAccountID, ua.AccountNumber, COALESCE(NULLIF(o.DisplayName, ''), payments_owner_name(ua.UnitAccountID))::varchar,
          CASE WHEN m.ToUnit THEN u.Address1 ELSE o.Address1 END, CASE WHEN m.ToUnit THEN u.City ELSE o.City END, CASE WHEN m.ToUnit THEN u.State ELSE o.State END,
@@ -1885,7 +1885,7 @@ LANGUAGE sql AS $$
          c.LegalName, c.LegalName, c.ClientCode, (SELECT s.MgmtCoID FROM MgmtCoSettings s ORDER BY s.MgmtCoID LIMIT 1), c.OfficialAddress1, c.OfficialAddress2,
          c.OfficialAddress3, c.OfficialCity, c.OfficialState, c.OfficialZip, c.OfficialPhone, c.OfficialFax, bk.RemitAddress1, bk.RemitAddress2, bk.RemitCity,
          bk.RemitState, bk.RemitZip, bk.LockboxType, bk.ScanLineType, bk.RemoveTAcctExtension, bk.CouponSettingID, c.StatementLateDays, c.StatementLateFee,
-         c.StatementLateFeePercentage, t.SystemTAcctID, r.DisplayName, r.Entity, true
+         c.StatementLateFeePercentage, t.SystemTAcctID, r.DisplayName, r.Entity
   FROM (SELECT x.*, x.UnitAccountID AS BilledID FROM BillingRecords x WHERE COALESCE(x.UnitAccountID, 0) <> 0
         UNION ALL
         SELECT x.*, a.UnitAccountID FROM BillingRecords x JOIN BillingRecordItems i ON i.BillingRecordID = x.BillingRecordID

@@ -3163,10 +3163,10 @@ LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_coa($1) ORDER BY 2 $$;
 -- year), per cost center when split: BudgetedAmount, and Balance the same amount.
 CREATE OR REPLACE FUNCTION rpt_budget(p_ClientID integer, p_Year integer, p_StartMonth integer, p_EndMonth integer, p_BudgetID integer, p_ByCostCenter boolean)
 RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, CostCenterID integer,
-  Year integer, BudgetedAmount numeric, Balance numeric, Used boolean)
+  Year integer, BudgetedAmount numeric, Balance numeric)
 LANGUAGE sql STABLE AS $$
   SELECT a.AccountID, a.AccountNumber, a.AccountName, a.AccountType, a.ParentID, CASE WHEN $6 THEN coalesce(bl.CostCenterID, 0) ELSE 0 END,
-         max(b.Year), coalesce(sum(bi.Amount), 0)::numeric(19,4), coalesce(sum(bi.Amount), 0)::numeric(19,4), false
+         max(b.Year), coalesce(sum(bi.Amount), 0)::numeric(19,4), coalesce(sum(bi.Amount), 0)::numeric(19,4)
   FROM Budgets b JOIN BudgetLines bl ON bl.BudgetID = b.BudgetID AND NOT coalesce(bl.IsDeleted, false)
     JOIN rpt_coa($1) a ON a.AccountID = bl.AccountID
     LEFT JOIN BudgetItems bi ON bi.BudgetLineID = bl.BudgetLineID AND NOT bi.IsDeleted AND bi.Month BETWEEN $3 AND $4
@@ -3201,45 +3201,45 @@ LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_balances($1, $2, $3, true) $$;
 -- "EXEC [LoadReportingAccountBudgetByRangeByID] <ClientID>, <Year>, <StartMonth>, <EndMonth>, <BudgetID>".
 CREATE OR REPLACE FUNCTION LoadReportingAccountBudgetByRangeByID(p_ClientID integer, p_Year integer, p_StartMonth integer, p_EndMonth integer, p_BudgetID integer)
 RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, CostCenterID integer,
-  Year integer, BudgetedAmount numeric, Balance numeric, Used boolean)
+  Year integer, BudgetedAmount numeric, Balance numeric)
 LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_budget($1, $2, $3, $4, $5, false) $$;
 
 -- "EXEC [LoadReportingAccountBudgetedByRangeByBudgetID] <ClientID>, <Year>, <StartMonth>, <EndMonth>, <BudgetID>".
 CREATE OR REPLACE FUNCTION LoadReportingAccountBudgetedByRangeByBudgetID(p_ClientID integer, p_Year integer, p_StartMonth integer, p_EndMonth integer, p_BudgetID integer)
 RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, CostCenterID integer,
-  Year integer, BudgetedAmount numeric, Balance numeric, Used boolean)
+  Year integer, BudgetedAmount numeric, Balance numeric)
 LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_budget($1, $2, $3, $4, $5, false) $$;
 
 -- "EXEC [PELRAVELLoadReportingAccountBudgetedByRange] <ClientID>, <StartMonth>, <EndMonth>, <BudgetID>".
 CREATE OR REPLACE FUNCTION PELRAVELLoadReportingAccountBudgetedByRange(p_ClientID integer, p_StartMonth integer, p_EndMonth integer, p_BudgetID integer)
 RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, CostCenterID integer,
-  Year integer, BudgetedAmount numeric, Balance numeric, Used boolean)
+  Year integer, BudgetedAmount numeric, Balance numeric)
 LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_budget($1, NULL, $2, $3, $4, false) $$;
 
 -- "EXEC [PELRAVELLoadReportingAccountBudgetedByRangeCC] <ClientID>, <Year>, <StartMonth>, <EndMonth>" (the year's budget).
 CREATE OR REPLACE FUNCTION PELRAVELLoadReportingAccountBudgetedByRangeCC(p_ClientID integer, p_Year integer, p_StartMonth integer, p_EndMonth integer)
 RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, CostCenterID integer,
-  Year integer, BudgetedAmount numeric, Balance numeric, Used boolean)
+  Year integer, BudgetedAmount numeric, Balance numeric)
 LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_budget($1, $2, $3, $4, 0, true) $$;
 
 -- "EXEC [PELRAVELLoadReportingAccountBudgetedByRangeByBudgetIDCC] <ClientID>, <Year>, <StartMonth>, <EndMonth>, <BudgetID>".
 CREATE OR REPLACE FUNCTION PELRAVELLoadReportingAccountBudgetedByRangeByBudgetIDCC(p_ClientID integer, p_Year integer, p_StartMonth integer, p_EndMonth integer, p_BudgetID integer)
 RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, CostCenterID integer,
-  Year integer, BudgetedAmount numeric, Balance numeric, Used boolean)
+  Year integer, BudgetedAmount numeric, Balance numeric)
 LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_budget($1, $2, $3, $4, $5, true) $$;
 
 -- "EXEC [PELRAVELLoadReportingAccountBudgetByRangeByIDCC] <ClientID>, <Year>, <StartMonth>, <EndMonth>, <BudgetID>".
 CREATE OR REPLACE FUNCTION PELRAVELLoadReportingAccountBudgetByRangeByIDCC(p_ClientID integer, p_Year integer, p_StartMonth integer, p_EndMonth integer, p_BudgetID integer)
 RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, CostCenterID integer,
-  Year integer, BudgetedAmount numeric, Balance numeric, Used boolean)
+  Year integer, BudgetedAmount numeric, Balance numeric)
 LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_budget($1, $2, $3, $4, $5, true) $$;
 
 -- "RPT_LoadAnnualBudget" (BudgetID) -> the budget's accounts with their year's amount.
 CREATE OR REPLACE FUNCTION RPT_LoadAnnualBudget(p_BudgetID integer)
 RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, CostCenterID integer,
-  Year integer, BudgetedAmount numeric, AnnualAmount numeric, Used boolean)
+  Year integer, BudgetedAmount numeric, AnnualAmount numeric)
 LANGUAGE sql STABLE AS $$
-  SELECT r.AccountID, r.AccountNumber, r.AccountName, r.AccountType, r.ParentID, r.CostCenterID, r.Year, r.BudgetedAmount, r.Balance, r.Used
+  SELECT r.AccountID, r.AccountNumber, r.AccountName, r.AccountType, r.ParentID, r.CostCenterID, r.Year, r.BudgetedAmount, r.Balance
   FROM Budgets b CROSS JOIN LATERAL rpt_budget(b.ClientID, b.Year, 1, 12, b.BudgetID, false) r WHERE b.BudgetID = $1
 $$;
 
