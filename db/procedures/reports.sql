@@ -1591,8 +1591,7 @@ BEGIN
   IF EXISTS (SELECT 1 FROM pg_cursors WHERE name = 'rpt_cashstatement_begin') THEN EXECUTE 'CLOSE rpt_cashstatement_begin'; END IF;
   EXECUTE 'DECLARE rpt_cashstatement_entries CURSOR WITH HOLD FOR
     SELECT g.GLID, g.TransactionID, date_trunc(''day'', g.PostingDate) AS PostingDate, g.Description, g.Amount, g.Debit, g.Source,
-           (SELECT p.CheckNumber FROM Payments p WHERE p.GLTransactionID = g.TransactionID AND p.PaymentGLAccountID = g.AccountID LIMIT 1) AS CheckNumber,
-           NULL::varchar AS Used
+           (SELECT p.CheckNumber FROM Payments p WHERE p.GLTransactionID = g.TransactionID AND p.PaymentGLAccountID = g.AccountID LIMIT 1) AS CheckNumber
     FROM GeneralLedger g WHERE g.AccountID = $1 AND NOT COALESCE(g.IsDeleted, false) AND g.PostingDate BETWEEN $2 AND $3
     ORDER BY g.PostingDate, g.GLID' USING p_accountid, p_start, p_end;
   EXECUTE 'DECLARE rpt_cashstatement_begin CURSOR WITH HOLD FOR
@@ -2727,10 +2726,10 @@ LANGUAGE sql STABLE AS $$
 $$;
 
 -- Each account of the client: its balance before the period, the period's charges, payments and adjustments (payments and
--- adjustments as positive amounts) and its balance at the end.
+-- adjustments as positive amounts) and its balance at the end. (The reports add Adj, the net adjustment, themselves.)
 CREATE OR REPLACE FUNCTION rpt_activity_summary(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp, p_TAcctID integer, p_CostCenterID integer)
 RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, DisplayName varchar, IsCurrent boolean, TAcctID integer, SystemTAcctID varchar,
-  PriorBalance numeric, Charges numeric, Payments numeric, ChargeAdjustments numeric, PaymentAdjustments numeric, Adj numeric, Balance numeric)
+  PriorBalance numeric, Charges numeric, Payments numeric, ChargeAdjustments numeric, PaymentAdjustments numeric, Balance numeric)
 LANGUAGE sql STABLE AS $$
   WITH prior AS (
     SELECT t.UnitAccountID, sum(t.Amount) AS Amt FROM ARTransactions t JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID
@@ -2743,7 +2742,7 @@ LANGUAGE sql STABLE AS $$
   SELECT r.UnitAccountID, r.AccountNumber::varchar, r.DisplayName::varchar, r.IsCurrent, coalesce($4, 0),
          (SELECT ta.SystemTAcctID FROM TransactionAccounts ta WHERE ta.TAcctID = $4)::varchar,
          coalesce(p.Amt, 0)::numeric(19,4), coalesce(a.Ch, 0)::numeric(19,4), coalesce(a.Pm, 0)::numeric(19,4),
-         coalesce(a.ChA, 0)::numeric(19,4), coalesce(a.PmA, 0)::numeric(19,4), (coalesce(a.PmA, 0) - coalesce(a.ChA, 0))::numeric(19,4),
+         coalesce(a.ChA, 0)::numeric(19,4), coalesce(a.PmA, 0)::numeric(19,4),
          (coalesce(p.Amt, 0) + coalesce(a.Ch, 0) - coalesce(a.Pm, 0) - coalesce(a.ChA, 0) + coalesce(a.PmA, 0))::numeric(19,4)
   FROM rpt_homeowner_rows r LEFT JOIN prior p ON p.UnitAccountID = r.UnitAccountID LEFT JOIN act a ON a.UnitAccountID = r.UnitAccountID
   WHERE r.ClientID = $1 ORDER BY r.AccountNumber
@@ -2752,13 +2751,13 @@ $$;
 -- HomeOwnerActivityReport: "GetHomeownerActivityReportData" (ClientID, StartDate, EndDate, TAcctID).
 CREATE OR REPLACE FUNCTION GetHomeownerActivityReportData(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp, p_TAcctID integer)
 RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, DisplayName varchar, IsCurrent boolean, TAcctID integer, SystemTAcctID varchar,
-  PriorBalance numeric, Charges numeric, Payments numeric, ChargeAdjustments numeric, PaymentAdjustments numeric, Adj numeric, Balance numeric)
+  PriorBalance numeric, Charges numeric, Payments numeric, ChargeAdjustments numeric, PaymentAdjustments numeric, Balance numeric)
 LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_activity_summary($1, $2, $3, $4, 0) $$;
 
 -- HomeownerActivityReportDetail: "GetHomeownerActivityReportDataDetailSumm" (the same) -> the accounts' summary.
 CREATE OR REPLACE FUNCTION GetHomeownerActivityReportDataDetailSumm(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp, p_TAcctID integer)
 RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, DisplayName varchar, IsCurrent boolean, TAcctID integer, SystemTAcctID varchar,
-  PriorBalance numeric, Charges numeric, Payments numeric, ChargeAdjustments numeric, PaymentAdjustments numeric, Adj numeric, Balance numeric)
+  PriorBalance numeric, Charges numeric, Payments numeric, ChargeAdjustments numeric, PaymentAdjustments numeric, Balance numeric)
 LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_activity_summary($1, $2, $3, $4, 0) $$;
 
 -- HomeownerActivityReportDetail: "GetHomeownerActivityReportDataDetail" (the same) -> the period's transactions with their kind.
@@ -2769,12 +2768,12 @@ LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_activity_detail($1, $2, $3, $4, 0) O
 -- The cost center forms: the same with a cost center (ClientID, StartDate, EndDate, TAcctID, CostCenterID).
 CREATE OR REPLACE FUNCTION RPT_GetHomeownerActivityReportDataCC(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp, p_TAcctID integer, p_CostCenterID integer)
 RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, DisplayName varchar, IsCurrent boolean, TAcctID integer, SystemTAcctID varchar,
-  PriorBalance numeric, Charges numeric, Payments numeric, ChargeAdjustments numeric, PaymentAdjustments numeric, Adj numeric, Balance numeric)
+  PriorBalance numeric, Charges numeric, Payments numeric, ChargeAdjustments numeric, PaymentAdjustments numeric, Balance numeric)
 LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_activity_summary($1, $2, $3, $4, $5) $$;
 
 CREATE OR REPLACE FUNCTION RPT_GetHomeownerActivityReportDataDetailSummCC(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp, p_TAcctID integer, p_CostCenterID integer)
 RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, DisplayName varchar, IsCurrent boolean, TAcctID integer, SystemTAcctID varchar,
-  PriorBalance numeric, Charges numeric, Payments numeric, ChargeAdjustments numeric, PaymentAdjustments numeric, Adj numeric, Balance numeric)
+  PriorBalance numeric, Charges numeric, Payments numeric, ChargeAdjustments numeric, PaymentAdjustments numeric, Balance numeric)
 LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_activity_summary($1, $2, $3, $4, $5) $$;
 
 CREATE OR REPLACE FUNCTION RPT_GetHomeownerActivityReportDataDetailCC(p_ClientID integer, p_StartDate timestamp, p_EndDate timestamp, p_TAcctID integer, p_CostCenterID integer)
@@ -3172,10 +3171,10 @@ LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_coa($1) ORDER BY 2 $$;
 -- year), per cost center when split: BudgetedAmount, and Balance the same amount.
 CREATE OR REPLACE FUNCTION rpt_budget(p_ClientID integer, p_Year integer, p_StartMonth integer, p_EndMonth integer, p_BudgetID integer, p_ByCostCenter boolean)
 RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, CostCenterID integer,
-  Year integer, BudgetedAmount numeric, Balance numeric, Used boolean)
+  Year integer, BudgetedAmount numeric, Balance numeric)
 LANGUAGE sql STABLE AS $$
   SELECT a.AccountID, a.AccountNumber, a.AccountName, a.AccountType, a.ParentID, CASE WHEN $6 THEN coalesce(bl.CostCenterID, 0) ELSE 0 END,
-         max(b.Year), coalesce(sum(bi.Amount), 0)::numeric(19,4), coalesce(sum(bi.Amount), 0)::numeric(19,4), false
+         max(b.Year), coalesce(sum(bi.Amount), 0)::numeric(19,4), coalesce(sum(bi.Amount), 0)::numeric(19,4)
   FROM Budgets b JOIN BudgetLines bl ON bl.BudgetID = b.BudgetID AND NOT coalesce(bl.IsDeleted, false)
     JOIN rpt_coa($1) a ON a.AccountID = bl.AccountID
     LEFT JOIN BudgetItems bi ON bi.BudgetLineID = bl.BudgetLineID AND NOT bi.IsDeleted AND bi.Month BETWEEN $3 AND $4
@@ -3210,45 +3209,45 @@ LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_balances($1, $2, $3, true) $$;
 -- "EXEC [LoadReportingAccountBudgetByRangeByID] <ClientID>, <Year>, <StartMonth>, <EndMonth>, <BudgetID>".
 CREATE OR REPLACE FUNCTION LoadReportingAccountBudgetByRangeByID(p_ClientID integer, p_Year integer, p_StartMonth integer, p_EndMonth integer, p_BudgetID integer)
 RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, CostCenterID integer,
-  Year integer, BudgetedAmount numeric, Balance numeric, Used boolean)
+  Year integer, BudgetedAmount numeric, Balance numeric)
 LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_budget($1, $2, $3, $4, $5, false) $$;
 
 -- "EXEC [LoadReportingAccountBudgetedByRangeByBudgetID] <ClientID>, <Year>, <StartMonth>, <EndMonth>, <BudgetID>".
 CREATE OR REPLACE FUNCTION LoadReportingAccountBudgetedByRangeByBudgetID(p_ClientID integer, p_Year integer, p_StartMonth integer, p_EndMonth integer, p_BudgetID integer)
 RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, CostCenterID integer,
-  Year integer, BudgetedAmount numeric, Balance numeric, Used boolean)
+  Year integer, BudgetedAmount numeric, Balance numeric)
 LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_budget($1, $2, $3, $4, $5, false) $$;
 
 -- "EXEC [PELRAVELLoadReportingAccountBudgetedByRange] <ClientID>, <StartMonth>, <EndMonth>, <BudgetID>".
 CREATE OR REPLACE FUNCTION PELRAVELLoadReportingAccountBudgetedByRange(p_ClientID integer, p_StartMonth integer, p_EndMonth integer, p_BudgetID integer)
 RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, CostCenterID integer,
-  Year integer, BudgetedAmount numeric, Balance numeric, Used boolean)
+  Year integer, BudgetedAmount numeric, Balance numeric)
 LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_budget($1, NULL, $2, $3, $4, false) $$;
 
 -- "EXEC [PELRAVELLoadReportingAccountBudgetedByRangeCC] <ClientID>, <Year>, <StartMonth>, <EndMonth>" (the year's budget).
 CREATE OR REPLACE FUNCTION PELRAVELLoadReportingAccountBudgetedByRangeCC(p_ClientID integer, p_Year integer, p_StartMonth integer, p_EndMonth integer)
 RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, CostCenterID integer,
-  Year integer, BudgetedAmount numeric, Balance numeric, Used boolean)
+  Year integer, BudgetedAmount numeric, Balance numeric)
 LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_budget($1, $2, $3, $4, 0, true) $$;
 
 -- "EXEC [PELRAVELLoadReportingAccountBudgetedByRangeByBudgetIDCC] <ClientID>, <Year>, <StartMonth>, <EndMonth>, <BudgetID>".
 CREATE OR REPLACE FUNCTION PELRAVELLoadReportingAccountBudgetedByRangeByBudgetIDCC(p_ClientID integer, p_Year integer, p_StartMonth integer, p_EndMonth integer, p_BudgetID integer)
 RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, CostCenterID integer,
-  Year integer, BudgetedAmount numeric, Balance numeric, Used boolean)
+  Year integer, BudgetedAmount numeric, Balance numeric)
 LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_budget($1, $2, $3, $4, $5, true) $$;
 
 -- "EXEC [PELRAVELLoadReportingAccountBudgetByRangeByIDCC] <ClientID>, <Year>, <StartMonth>, <EndMonth>, <BudgetID>".
 CREATE OR REPLACE FUNCTION PELRAVELLoadReportingAccountBudgetByRangeByIDCC(p_ClientID integer, p_Year integer, p_StartMonth integer, p_EndMonth integer, p_BudgetID integer)
 RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, CostCenterID integer,
-  Year integer, BudgetedAmount numeric, Balance numeric, Used boolean)
+  Year integer, BudgetedAmount numeric, Balance numeric)
 LANGUAGE sql STABLE AS $$ SELECT * FROM rpt_budget($1, $2, $3, $4, $5, true) $$;
 
 -- "RPT_LoadAnnualBudget" (BudgetID) -> the budget's accounts with their year's amount.
 CREATE OR REPLACE FUNCTION RPT_LoadAnnualBudget(p_BudgetID integer)
 RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, CostCenterID integer,
-  Year integer, BudgetedAmount numeric, AnnualAmount numeric, Used boolean)
+  Year integer, BudgetedAmount numeric, AnnualAmount numeric)
 LANGUAGE sql STABLE AS $$
-  SELECT r.AccountID, r.AccountNumber, r.AccountName, r.AccountType, r.ParentID, r.CostCenterID, r.Year, r.BudgetedAmount, r.Balance, r.Used
+  SELECT r.AccountID, r.AccountNumber, r.AccountName, r.AccountType, r.ParentID, r.CostCenterID, r.Year, r.BudgetedAmount, r.Balance
   FROM Budgets b CROSS JOIN LATERAL rpt_budget(b.ClientID, b.Year, 1, 12, b.BudgetID, false) r WHERE b.BudgetID = $1
 $$;
 
