@@ -3246,8 +3246,11 @@ Public Class Enums
         None = 23
         ACH_Manual = 24
         ACH_Transfer = ACH
-        Electronic_Manual = Avid
-        Electronic_Web = Veltalix
+        ' An alias may be the name ToString gives its value, so it carries its member's attributes.
+        <Description("Avid")>
+        <Custom(PAYMENT_TYPE_AP_VALUE, "1024")> Electronic_Manual = Avid
+        <Description("Veltalix")>
+        <Custom(PAYMENT_TYPE_AP_VALUE, "512")> Electronic_Web = Veltalix
         International_Wire = 28
         Letter_Of_Credit = 29
         Wire_Overseas = 30
