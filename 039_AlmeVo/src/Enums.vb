@@ -5126,22 +5126,22 @@ Public Class Enums
         Prepared = 57
         Updated = 58
         ' Names the 005 (Caliber) files use.
-        APApproval = 59
-        AutomaticPost = 60
-        BdApproved = 61
-        BoardApproval = 62
-        CreateInvoice = 63
-        ManagerApproval = 64
-        Posted = 65
+        APApproval = InvoiceAPApproved
+        AutomaticPost = InvoicePostedToGL
+        BdApproved = InvoiceBoardApproved
+        BoardApproval = InvoiceBoardApproved
+        CreateInvoice = InvoiceCreated
+        ManagerApproval = InvoiceMgrApproved
+        Posted = InvoicePostedToGL
         Processed = 66
-        Ready2Pay = 67
+        Ready2Pay = InvoiceReadyToPay
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         ManagerApproved = ManagerApprovedFlagWasSet
         PostedToGL = PostedToGLFlagWasSet
         ' The override actions the 005 invoice forms (g4's) log.
-        APOverride = 68
-        BoardOverride = 69
-        ManagerOverride = 70
+        APOverride = InvoiceAPApproved
+        BoardOverride = InvoiceBoardApproved
+        ManagerOverride = InvoiceMgrApproved
     End Enum
 
     Public Enum WorkFlowItemTypes
