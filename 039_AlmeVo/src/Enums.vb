@@ -520,8 +520,8 @@ Public Class Enums
         NoAuthorization_CoveredSecondOffense = 303
         None = 304
         Not_Featured = 305
-        Note_Added = 306
-        NoteAdded = 307
+        Note_Added = Note
+        NoteAdded = Note
         NoteChangeSupervisor = 308
         NotificationForNoteInsertsOnX = 309
         NotificationForNoteInsertsWithOverridesForClientID = 310
@@ -633,28 +633,28 @@ Public Class Enums
         ' Names the invoice entry part (024) uses: those that name a member above are joined to it.
         ProcessGLEntriesPosted = GLEntryPosted
         ' Names the BelteLin (070) files use.
-        ARLockboxProcessingCompleted = 368
-        ARLockboxProcessingFailed = 369
-        ARLockboxProcessingNoRecords = 370
-        BatchHasNoLockboxRecords = 371
-        BatchLockboxFailed = 372
-        BatchLockboxSuccess = 373
-        CaliberPaymentGatewayClientAddFailure = 374
-        CaliberPaymentGatewayClientAdded = 375
-        ChargebackProcessingFailure = 376
-        ChargebackReceived = 377
-        General = 378
-        Generic = 379
+        ARLockboxProcessingCompleted = AutoBankInt_Lockbox_Success
+        ARLockboxProcessingFailed = AutoBankInt_Lockbox_Failure
+        ARLockboxProcessingNoRecords = AutoBankInt_Lockbox_NoRecords
+        BatchHasNoLockboxRecords = AutoBankInt_Lockbox_NoRecords
+        BatchLockboxFailed = AutoBankInt_Lockbox_Failure
+        BatchLockboxSuccess = AutoBankInt_Lockbox_Success
+        CaliberPaymentGatewayClientAddFailure = PaymentGateway_AddPropertyFailed
+        CaliberPaymentGatewayClientAdded = PaymentGateway_AddPropertySuccessful
+        ChargebackProcessingFailure = ChargebackError
+        ChargebackReceived = ChargebackPosted
+        General = ACHFileGenerated
+        Generic = ACHFilePosted
         InvalidBankAccountNumberAlert = 380
         LockboxCheckAmountFromELMENIALockboxIsInvalid = 381
-        LockboxCheckAmountFromELMENIALockboxIsZero = 382
-        LockboxDataFailed = 383
-        LockboxFailure = 384
-        LockboxProcessed = 385
-        LockboxSuccess = 386
-        NSFCheck = 387
-        NoAccountMatchOnLockboxRefNumber = 388
-        PaymentReturned = 389
+        LockboxCheckAmountFromELMENIALockboxIsZero = AutoBankInt_Lockbox_ZeroAmount
+        LockboxDataFailed = AutoBankInt_Lockbox_Failure
+        LockboxFailure = AutoBankInt_Lockbox_Failure
+        LockboxProcessed = LockBoxFileProcessed
+        LockboxSuccess = AutoBankInt_Lockbox_Success
+        NSFCheck = NSFReported_AR
+        NoAccountMatchOnLockboxRefNumber = AutoBankInt_Lockbox_Mismatch
+        PaymentReturned = PaymentGateway_TransactionRejected
         TaskNotProcessed = 390
         ' The names the main window (005 frmMain) raises these alerts under, and its eBmail events.
         ev_SystemMessage = GlobalMessage
@@ -662,9 +662,9 @@ Public Class Enums
         eBmailCreated = 391
         eBmailProcessListener = 392
         ' Names the 005 (Caliber) files use.
-        ACHBankNotice = 393
-        ArchitecturalSent = 394
-        ArchitecturalSentToManagementCompany = 395
+        ACHBankNotice = ACHFileRolledBack
+        ArchitecturalSent = ArchitecturalItemAlert
+        ArchitecturalSentToManagementCompany = ManagementCompanyArchitectural
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
         GLEntriesPosted = GLEntryPosted
         NewCorrectionRequest = CorrectionRequest
@@ -677,18 +677,18 @@ Public Class Enums
         NewReviewRequest = ReviewRequest
         NewReviewRequest_Resolved = ReviewRequestUpdated
         RequestResolved = AccountingRequestResponse
-        AREntryReceipt = 396
-        NewRefundApprovalNeeded = 397
+        AREntryReceipt = AccountingRequestResponse
+        NewRefundApprovalNeeded = RefundRequest
         ' Names the 005 (Caliber) files use.
-        ARTransaction = 398
-        GeneralLedgerMovement = 399
+        ARTransaction = AccountingRequestResponse
+        GeneralLedgerMovement = BankAccountReconciliationReversed
         MessageArrived = MessageToUser
-        Reconciliation = 401
+        Reconciliation = BankAccountReconciliation
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
-        Invoice_AP_Approval_Requested = 402
-        Invoice_Board_Approval_Requested = 403
-        Invoice_Manager_Approval_Requested = 404
-        Invoice_Ready_to_Pay = 405
+        Invoice_AP_Approval_Requested = InvoiceAPApproved
+        Invoice_Board_Approval_Requested = InvoiceBoardApproved
+        Invoice_Manager_Approval_Requested = InvoiceMGRApproved
+        Invoice_Ready_to_Pay = InvoiceReadyToPay
     End Enum
 
     Public Enum AlertGatewayTypes
