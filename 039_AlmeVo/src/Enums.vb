@@ -2971,17 +2971,17 @@ Public Class Enums
         AccountContact = 407
         ArcAction = 408
         ArcPrintedDocument = 409
-        ArcRequest = 410
+        ArcRequest = Architectural
         ArchArb = 411
-        Architectural_DOCUMENT = 412
+        Architectural_DOCUMENT = Architectural
         CRMNote = 413
         CaseInfo = 414
         DelinquencyAction = 415
         DelqInfo = 416
-        NOTE_ARCHITECTURAL = 417
+        NOTE_ARCHITECTURAL = Architectural
         PDOC_ACTN_LINK = 418
         PrintLetterJobItem = 419
-        tblArchitectural = 420
+        tblArchitectural = Architectural
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
         Account = UnitAccount
         Accounts = UnitAccount
@@ -3006,7 +3006,7 @@ Public Class Enums
         EscrowDoc = 432
         EscrowDocTemplate = 433
         LetterHeadDocument = 434
-        ObjOwner = 435
+        ObjOwner = Owner
         RootItem = 436
         UnitCouponBookAccount = 437
         ' The AP check printing wrapper (041 OldWrapper) logs its errors under this.
