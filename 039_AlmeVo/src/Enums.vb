@@ -3235,12 +3235,12 @@ Public Class Enums
         CreditPayments = 14
         ' Names the 005 (Caliber) files use.
         ACHIAT = 15
-        CentralDispersing = CentralDisbursing
+        CentralDispersing = 16
         CreditAdjustment = 17
         NEFTADaily = 18
         NEFTAMonthCheck = 19
         NEFTAWeekCheck = 20
-        ThirdParty = ThirdPartyVendor
+        ThirdParty = 21
         UnitAccountACH = 22
         ' Names the program's (005) invoice payment forms use.
         None = 23
@@ -3259,10 +3259,10 @@ Public Class Enums
         Checks = -73
         LegacyCheck = -74
         EFT = -75
-        AvidPayments = Avid
+        AvidPayments = -76
         ACHPayment_AnylineOLB = -60
-        AvidFundsTransfer = Avid
-        AvidPayCard = Avid
+        AvidFundsTransfer = -61
+        AvidPayCard = -62
         CheckACS = -63
         CheckQUAVENO = -64
         EFTDraft = -65
@@ -3271,7 +3271,7 @@ Public Class Enums
         ManualCheckQUAVENO = -68
         ManualEFT = -69
         ManualWire = -70
-        VeltalixPayCard = Veltalix
+        VeltalixPayCard = -71
         WireTransferDraft = -72
     End Enum
 
