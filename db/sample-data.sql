@@ -242,25 +242,25 @@ INSERT INTO Clients (ClientName, LegalName, ClientCode, FYStartMonth, DivisionID
 -- Chart of accounts: types, banks, then each association's accounts (the bank accounts are linked
 -- to a bank: 1000 operating, 1010 reserve).
 INSERT INTO AccountTypes (AccountType, DebitPositive, DisplayOrder) VALUES
-  ('Asset', true, 1), ('Liability', false, 2), ('Equity', false, 3), ('Income', false, 4), ('Expense', true, 5);
+  ('Asset', true, 1), ('Liability', false, 3), ('Bank', true, 2), ('Income', false, 5), ('Expense', true, 6), ('Equity', false, 4);
 INSERT INTO Banks (Name, ShortName, Address1, City, State, Zip, Country, Phone, RoutingNumber, Fractional) VALUES
   ('First Community Bank', 'FCB', '20 Main St', 'Springfield', 'OR', '97477', 'USA', '555-0200', '123000018', '12-3/1230'),
   ('Coastal Savings Bank', 'CSB', '5 Pier Rd', 'Springfield', 'OR', '97477', 'USA', '555-0300', '321000021', '32-1/3210');
 INSERT INTO Accounts (ClientID, AccountNumber, AccountName, AccountTypeID, DisplayOrder, IsBankLink, BankID, BankAccountNumber, Reserve, CheckNumberSeries, StartingCheckNumber) VALUES
-  (1, '1000', 'Operating Cash', 1, 1, true, 1, '4400110001', false, 0, 1001),
-  (1, '1010', 'Reserve Cash', 1, 2, true, 2, '5500110002', true, 0, 1),
+  (1, '1000', 'Operating Cash', 3, 1, true, 1, '4400110001', false, 0, 1001),
+  (1, '1010', 'Reserve Cash', 3, 2, true, 2, '5500110002', true, 0, 1),
   (1, '1200', 'Homeowner Receivables', 1, 3, false, 0, NULL, false, 0, 1),
   (1, '2000', 'Accounts Payable', 2, 4, false, 0, NULL, false, 0, 1),
-  (1, '3000', 'Retained Earnings', 3, 5, false, 0, NULL, false, 0, 1),
+  (1, '3000', 'Retained Earnings', 6, 5, false, 0, NULL, false, 0, 1),
   (1, '4000', 'Assessment Income', 4, 6, false, 0, NULL, false, 0, 1),
   (1, '4100', 'Late Fee Income', 4, 7, false, 0, NULL, false, 0, 1),
   (1, '5000', 'Landscaping', 5, 8, false, 0, NULL, false, 0, 1),
   (1, '5100', 'Utilities', 5, 9, false, 0, NULL, false, 0, 1),
-  (2, '1000', 'Operating Cash', 1, 1, true, 1, '4400220001', false, 0, 2001),
-  (2, '1010', 'Reserve Cash', 1, 2, true, 2, '5500220002', true, 0, 1),
+  (2, '1000', 'Operating Cash', 3, 1, true, 1, '4400220001', false, 0, 2001),
+  (2, '1010', 'Reserve Cash', 3, 2, true, 2, '5500220002', true, 0, 1),
   (2, '1200', 'Owner Receivables', 1, 3, false, 0, NULL, false, 0, 1),
   (2, '2000', 'Accounts Payable', 2, 4, false, 0, NULL, false, 0, 1),
-  (2, '3000', 'Retained Earnings', 3, 5, false, 0, NULL, false, 0, 1),
+  (2, '3000', 'Retained Earnings', 6, 5, false, 0, NULL, false, 0, 1),
   (2, '4000', 'Owner Dues Income', 4, 6, false, 0, NULL, false, 0, 1),
   (2, '4200', 'Rental Management Fees', 4, 7, false, 0, NULL, false, 0, 1),
   (2, '5200', 'Repairs and Maintenance', 5, 8, false, 0, NULL, false, 0, 1);
@@ -811,7 +811,7 @@ INSERT INTO Clients (ClientName, LegalName, ClientCode, FYStartMonth, DivisionID
   ('Lakeside Corporate', 'Lakeside Property Management LLC', 'LPM', 1, 1, 5, 1, true, '93-1000009', '100 Harbor Way', 'Springfield', 'OR', '97477');
 INSERT INTO Accounts (ClientID, AccountNumber, AccountName, AccountTypeID, DisplayOrder, IsBankLink, BankID, BankAccountNumber, Reserve, CheckNumberSeries, StartingCheckNumber)
 SELECT c.ClientID, v.Num, v.Name, v.TypeID, v.Ord, v.Bank > 0, v.Bank, v.BankNum, false, 0, v.FirstCheck
-FROM Clients c, (VALUES ('1000', 'Operating Cash', 1, 1, 1, '4400990001', 3001), ('1200', 'Client Receivables', 1, 2, 0, NULL, 1),
+FROM Clients c, (VALUES ('1000', 'Operating Cash', 3, 1, 1, '4400990001', 3001), ('1200', 'Client Receivables', 1, 2, 0, NULL, 1),
                         ('4000', 'Management Fee Income', 4, 3, 0, NULL, 1)) v (Num, Name, TypeID, Ord, Bank, BankNum, FirstCheck)
 WHERE c.ClientCode = 'LPM';
 INSERT INTO CostCenters (ClientID, CostCenterName, CostCenterNumber, Description) SELECT ClientID, 'Corporate', 1, 'Company operations' FROM Clients WHERE ClientCode = 'LPM';
@@ -919,7 +919,7 @@ SELECT 1, 1, 2, x.n, x.d::timestamp, false, true, e.EmployeeID FROM (VALUES ('Bo
 -- Bank and what it owes the associations; and two invoices the associations paid through it (PaymentType -3), waiting to be
 -- disbursed: GL-1003 of Willow Creek HOA and BSE-2003 of Harbor View Rentals; loading again leaves one of each.
 INSERT INTO Accounts (ClientID, AccountNumber, AccountName, AccountTypeID, DisplayOrder, IsBankLink, BankID, BankAccountNumber, Reserve, CheckNumberSeries, StartingCheckNumber)
-SELECT x.* FROM (VALUES (-1, '1000', 'Disbursing Cash', 1, 1, true, 1, '4400119999', false, 0, 5001),
+SELECT x.* FROM (VALUES (-1, '1000', 'Disbursing Cash', 3, 1, true, 1, '4400119999', false, 0, 5001),
                         (-1, '2100', 'Due to Associations', 2, 2, false, 0, NULL, false, 0, 1)) x
 WHERE NOT EXISTS (SELECT 1 FROM Accounts a WHERE a.ClientID = -1 AND a.AccountNumber = x.column2);
 INSERT INTO Invoices (ClientID, PayeeType, PayeeID, InvoiceNumber, InvoiceDate, DueDate, PostingDate, Amount, APGLAccountID, PaymentTypeID,
@@ -1049,12 +1049,12 @@ WHERE c.ClientCode = 'LPM' AND p.PostingCode = 'MGMT' AND i.Name = 'Monthly mana
 -- Owner account's Web Access page (issue 32, helper h15): a final notice bars the owner's web login, so Tom Baker's
 -- account (WCH-0003, at that stage) shows web login not authorized.
 UPDATE DelinquencyStages SET DoNotAllowWebLogin = true WHERE StageCode = 'FIN';
--- Ledger jobs (issue 43, helper h43): the cash type stands for bank accounts (IsBankLink: New Account's Bank Information),
+-- Ledger jobs (issue 43, helper h43): the Bank type stands for bank accounts (IsBankLink: New Account's Bank Information),
 -- and Willow Creek HOA has a second account at the bank of its operating cash, 1020 Money Market at First Community Bank,
 -- made as the chart of accounts' New Account saves one (SaveAccount), so a bank transfer from 1000 has a destination.
-UPDATE AccountTypes SET IsBankLink = true WHERE AccountType = 'Asset';
+UPDATE AccountTypes SET IsBankLink = true WHERE AccountType = 'Bank';
 DO $$ BEGIN
-  PERFORM SaveAccount(0, c.ClientID, '1020', 'Money Market', 1, 0, 10, 0, NULL, b.BankID, '4400110003', 0, 1, false, false, false, false, false,
+  PERFORM SaveAccount(0, c.ClientID, '1020', 'Money Market', 3, 0, 10, 0, NULL, b.BankID, '4400110003', 0, 1, false, false, false, false, false,
                       false, false, NULL, false, false, false, NULL, false, 0, 1)
   FROM Clients c, Banks b WHERE c.ClientCode = 'WCH' AND b.Name = 'First Community Bank';
 END $$;

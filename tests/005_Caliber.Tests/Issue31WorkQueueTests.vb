@@ -135,8 +135,8 @@ Public Class Issue31WorkQueueTests
                         f.GetType().GetMethod("LoadAccountTypes", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
                         Dim types As Object = Member(f, "cboAccountTypes")
                         Dim items = CType(types.Items, IEnumerable).Cast(Of Common_Objects.ListItem)().ToList()
-                        Assert.Equal({"", "Asset", "Liability", "Equity", "Income", "Expense"}, items.Select(Function(i) i.Text).ToArray())
-                        Assert.True(CType(items(1).Tag, AccountType).IsBankLink)
+                        Assert.Equal({"", "Asset", "Bank", "Liability", "Equity", "Income", "Expense"}, items.Select(Function(i) i.Text).ToArray())
+                        Assert.True(CType(items(2).Tag, AccountType).IsBankLink)
                     End Using
                 End Sub)
     End Sub

@@ -83,7 +83,7 @@ Public Class Issue43LedgerTests
     End Sub
 
     ' Chart of accounts > New Account (frmAccount): the Bank Information group opens for the cash
-    ' (Asset) type, which stands for bank accounts, and stays closed for an income account.
+    ' (Bank) type, which stands for bank accounts, and stays closed for an income account.
     <Fact>
     Public Sub NewAccount_OpensTheBankInformationForTheCashType()
         Sta.Run(Sub()
@@ -91,7 +91,7 @@ Public Class Issue43LedgerTests
                         f.Show()
                         Dim types As Object = Member(f, "_cboAccountTypes")
                         Dim bank = CType(Member(f, "_GroupBox3"), Control)
-                        types.SelectedItem = CType(types.Items, IEnumerable).Cast(Of Common_Objects.ListItem)().First(Function(i) i.Text = "Asset")
+                        types.SelectedItem = CType(types.Items, IEnumerable).Cast(Of Common_Objects.ListItem)().First(Function(i) i.Text = "Bank")
                         Assert.True(bank.Enabled)
                         types.SelectedItem = CType(types.Items, IEnumerable).Cast(Of Common_Objects.ListItem)().First(Function(i) i.Text = "Income")
                         Assert.False(bank.Enabled)
