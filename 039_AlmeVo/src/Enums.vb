@@ -3265,7 +3265,8 @@ Public Class Enums
         AvidPayments = -76
         ACHPayment_AnylineOLB = -60
         AvidFundsTransfer = -61
-        AvidPayCard = -62
+        <Description("Avid")>
+        <Custom(PAYMENT_TYPE_AP_VALUE, "1024")> AvidPayCard = Avid
         CheckACS = -63
         CheckQUAVENO = -64
         EFTDraft = -65
@@ -3274,7 +3275,8 @@ Public Class Enums
         ManualCheckQUAVENO = -68
         ManualEFT = -69
         ManualWire = -70
-        VeltalixPayCard = -71
+        <Description("Veltalix")>
+        <Custom(PAYMENT_TYPE_AP_VALUE, "512")> VeltalixPayCard = Veltalix
         WireTransferDraft = -72
     End Enum
 

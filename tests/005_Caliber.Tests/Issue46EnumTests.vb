@@ -261,6 +261,32 @@ Public Class Issue46EnumTests
         Next
     End Sub
 
+    ' Point 7 (PaymentTypes): Veltalix taken into the accepted AP payment types, then Veltalix pay automation
+    ' switched on and off again in Management Company settings: the off switch takes Veltalix's type off.
+    <Fact>
+    Public Sub VeltalixAutomationSwitchedOff_TakesVeltalixOffTheAcceptedPaymentTypes()
+        Sta.Run(Sub()
+                    Using types As New Caliber.frmAcceptedAPPaymentTypes()
+                        types.Show()
+                        Dim list = CType(Member(types, "clbTypes"), CheckedListBox)
+                        For i = 0 To list.Items.Count - 1
+                            list.SetItemChecked(i, list.Items(i).ToString() = "Veltalix")
+                        Next
+                        Invoke(types, "btnOK_Click", Nothing, EventArgs.Empty)
+                    End Using
+                    Assert.Equal(512, Caliber.Globals.gMgmtCO.AcceptedPaymentTypes)
+                    For Each allow In {True, False}
+                        Using boxes = Closer(Sub() Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Modal).ToList().ForEach(Sub(d) d.Close())),
+                              f As New Caliber.frmManagementCompanySettings()
+                            f.Show()
+                            Member(f, "chkEnableVeltalixPayAutomation").Checked = allow
+                            Invoke(f, "btnSave_Click", Nothing, EventArgs.Empty)
+                        End Using
+                    Next
+                    Assert.Equal(0, New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr).AcceptedPaymentTypes)
+                End Sub)
+    End Sub
+
     ' Point 8. Output Queued Coupons (the coupon queue's output, into the chosen folder) for a coupon
     ' queued for WCH-0002 of Willow Creek HOA, whose coupons are Optimal's: the Optimal coupon list is
     ' written with its line.
