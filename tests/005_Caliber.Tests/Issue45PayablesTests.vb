@@ -1,3 +1,4 @@
+Imports System.Drawing
 Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
@@ -17,6 +18,8 @@ Public Class Issue45PayablesTests
         Common_Objects.Globals.DT = mDB.Data
         GetType(AP___Invoice_Entry.frmInvoiceEntry).Assembly.GetType("AP___Invoice_Entry.Globals").GetProperty("DT").SetValue(Nothing, mDB.Data)
         Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
+        Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+        Caliber.Globals.gCore.LoadStubs()
     End Sub
 
     ' Pumps the window's messages until the condition holds (at most 30 s): the forms load on BackgroundWorkers.
@@ -103,7 +106,75 @@ Public Class Issue45PayablesTests
                             posted.Show()
                         End Using
                     End Using
+                    ' View Posted Checks: the viewer opens (its load waits on its status dialog) and lists the disbursing checks.
+                    Using viewer As New Caliber.frmCDPaymentViewer()
+                        viewer.Show()
+                        Assert.Equal(mDB.Read("SELECT count(*) FROM Payments WHERE ClientID = -1").Rows(0)(0), CLng(viewer.dgMain.Rows.Count))
+                    End Using
                 End Sub)
+    End Sub
+
+    ' Check images (45.3): check 2001's check drawn for its invoice as the payments window draws those it doesn't print
+    ' (CheckPrinting, silent) stores its check and stub images; Select in the Payment Viewer shows the stored check, not
+    ' "Check Image Missing".
+    <Fact>
+    Public Sub CheckImage_StoredForThePayment_IsShownByThePaymentViewer()
+        Dim shown As Bitmap = Nothing
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmPaymentViewer(), answerer As New Timer With {.Interval = 300, .Enabled = True}
+                        AddHandler answerer.Tick, Sub()
+                                                      For Each v In Application.OpenForms.OfType(Of Caliber.frmPaymentViewerDetails)().Where(Function(x) x.Visible).ToArray()
+                                                          shown = New Bitmap(v.pbCheck.Image) : v.Close()
+                                                      Next
+                                                      Answer()
+                                                  End Sub
+                        f.Show()
+                        f.chkCAll.Checked = True
+                        f.rdAll.Checked = True
+                        f.btnRefresh.PerformClick()
+                        Dim row = f.dgMain.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CType(r.Tag, APClasses.Payment).CheckNumber = "2001")
+                        Dim p = CType(row.Tag, APClasses.Payment), d As CaliberData.Data = mDB.Data, linked As New DataSet, er As String = ""
+                        Assert.True(d.SelectFill("EXEC LoadInvoicesLinkedToPayment " & p.PaymentID, "Inv", linked, er), er)
+                        p.Invoices.Add(New APClasses.Invoice(linked.Tables("Inv").Rows(0), d.ConnectionString, d.URL, d.ConnectionType, 1))
+                        Dim client As New APClasses.ClientAccountCollection(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.ClientID = p.ClientID, .APBasis = p.APBasis}
+                        Dim account As New APClasses.AccountPaymentCollection(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.ClientID = p.ClientID, .AccountID1 = p.PaymentGLAccountID1}
+                        Assert.True(New APClasses.CheckPrinting(False, False, d.ConnectionString, d.URL, d.ConnectionType, 1).PrintCheck(p, account, client, True, "Invoice # BSE-1990", New PrintDialog()))
+                        f.dgMain.ClearSelection()
+                        row.Selected = True
+                        f.btnSelect.PerformClick()
+                    End Using
+                End Sub)
+        Dim stored = mDB.Read("SELECT ImageBLOB FROM PaymentImages i JOIN Payments p ON p.PaymentID = i.PaymentID WHERE p.CheckNumber = ? AND i.ImageType = 0", "2001")
+        Using check As New Bitmap(New IO.MemoryStream(CType(stored.Rows.Cast(Of DataRow)().Single()(0), Byte())))
+            Assert.Equal(check.Size, shown.Size)
+            Assert.Equal(check.GetPixel(check.Width \ 4, check.Height \ 4), shown.GetPixel(check.Width \ 4, check.Height \ 4))
+        End Using
+    End Sub
+
+    ' Remit Funds to Rental Owners (45.5): ticking Harbor View Rentals lists its owners with what each may be remitted; Post, paid from
+    ' Operating Cash, writes the invoice of Owen Reed's $200 to the owner.
+    <Fact>
+    Public Sub RemitFunds_ListsHarborViewsOwners_AndPostsTheInvoiceToOwenReed()
+        Dim listed As String() = Nothing
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmRemitFundsForRentalOwners(), answerer As New Timer With {.Interval = 300, .Enabled = True}
+                        AddHandler answerer.Tick, Sub()
+                                                      For Each a In Application.OpenForms.OfType(Of Caliber.frmSelectPaymentAccount)().Where(Function(x) x.Visible).ToArray()
+                                                          a.cmbPaymentGLs.SelectedItem = a.cmbPaymentGLs.Items.Cast(Of Object)().First(Function(i) i.ToString() = "1000 - Operating Cash")
+                                                          a.btnContinue.PerformClick()
+                                                      Next
+                                                      Answer()
+                                                  End Sub
+                        f.Show()
+                        f.tvClients.GetNodeList().Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().Single(Function(n) CStr(n.GetValue(0)) = "Harbor View Rentals").Checked = True
+                        listed = f.dgMain.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(1).Value & "|" & r.Cells(3).Value)).ToArray()
+                        f.btnPost.PerformClick()
+                    End Using
+                End Sub)
+        Assert.Equal({"Priya Shah|$0.00", "Owen Reed|$200.00"}, listed)
+        Dim written = mDB.Read("SELECT i.Amount, i.PaymentGLAccountID, a.AccountNumber FROM Invoices i JOIN Accounts a ON a.AccountID = i.PaymentGLAccountID " &
+                               "WHERE i.InvoiceNumber = ? AND i.PayeeID = (SELECT c.ContactID FROM Contacts c WHERE c.DisplayName = ?)", "REMIT", "Owen Reed")
+        Assert.Equal({"200|1000"}, written.Rows.Cast(Of DataRow)().Select(Function(r) CDec(r(0)).ToString("0") & "|" & r(2)).ToArray())
     End Sub
 
     ' AP workflow (45.6): a stage saved with no name (the AP setup's save) is loaded back with its process, with an empty name.
