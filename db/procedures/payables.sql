@@ -1218,12 +1218,17 @@ LANGUAGE sql STABLE AS $$
   ORDER BY cc.CostCenterNumber
 $$;
 
--- frmInvoiceEntry: "EXEC LoadVendorCodeClientLinks <VendorID>, <ClientID>" -> the vendor's account number there.
+-- frmInvoiceEntry, 060: "EXEC LoadVendorCodeClientLinks <VendorID>, <ClientID>" -> the vendor's line item codes the association books
+-- (SaveVendorCodeDetails), each with its description, expense account and cost center (VendorCodeClientSetting).
+DROP FUNCTION IF EXISTS LoadVendorCodeClientLinks(integer, integer);
 CREATE OR REPLACE FUNCTION LoadVendorCodeClientLinks(VendorID integer, ClientID integer) RETURNS TABLE (VendorCodeID integer, VendorID integer,
-  ClientID integer, VendorCode varchar, AccountNumber varchar)
+  ClientID integer, VendorCode varchar, Description varchar, LinkID integer, ExpenseGLAccountID integer, ExpenseGLAccount text, CostCenterID integer,
+  CostCenter varchar)
 LANGUAGE sql STABLE AS $$
-  SELECT a.VendorAssignmentID, a.VendorID, a.RefID, v.VendorCode, a.AccountNumber FROM VendorAssignments a JOIN Vendors v ON v.VendorID = a.VendorID
-  WHERE a.VendorID = $1 AND a.RefType = 1 AND a.RefID = $2
+  SELECT d.VendorCodeID, d.VendorID, d.ClientID, d.Code, d.Description, d.VendorCodeID, d.ExpenseGLAccountID, a.AccountNumber || ' - ' || a.AccountName,
+    d.CostCenterID, c.CostCenterName
+  FROM VendorCodeDetails d LEFT JOIN Accounts a ON a.AccountID = d.ExpenseGLAccountID LEFT JOIN CostCenters c ON c.CostCenterID = d.CostCenterID
+  WHERE d.VendorID = $1 AND d.ClientID = $2 ORDER BY d.Code
 $$;
 
 -- frmInvoiceEntry (rental remittance): "EXEC [LoadRentalAPPostingCodes] <ClientID>" -> the charge posting codes.
