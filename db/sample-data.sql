@@ -916,10 +916,11 @@ INSERT INTO Notes (RefType, RefID, Type, Note, NoteDate, InternalViewOnly, Board
 SELECT 1, 1, 2, x.n, x.d::timestamp, false, true, e.EmployeeID FROM (VALUES ('Board asked for a pool fence quote', '2026-02-10', 'maria.lopez@example.com'),
   ('Quote sent to the board', '2026-02-12', 'grace.hill@example.com')) x(n, d, m) JOIN Employees e ON e.Email = x.m;
 -- Central disbursing: the management company's own accounts (ClientID -1, as its payments): its disbursing cash at First Community
--- Bank and what it owes the associations; and two invoices the associations paid through it (PaymentType -3), waiting to be
+-- Bank (of account type 3, the type frmCentralDisbursing takes as its bank account: its checks are drawn on it and it is credited)
+-- and what it owes the associations; and two invoices the associations paid through it (PaymentType -3), waiting to be
 -- disbursed: GL-1003 of Willow Creek HOA and BSE-2003 of Harbor View Rentals; loading again leaves one of each.
 INSERT INTO Accounts (ClientID, AccountNumber, AccountName, AccountTypeID, DisplayOrder, IsBankLink, BankID, BankAccountNumber, Reserve, CheckNumberSeries, StartingCheckNumber)
-SELECT x.* FROM (VALUES (-1, '1000', 'Disbursing Cash', 1, 1, true, 1, '4400119999', false, 0, 5001),
+SELECT x.* FROM (VALUES (-1, '1000', 'Disbursing Cash', 3, 1, true, 1, '4400119999', false, 0, 5001),
                         (-1, '2100', 'Due to Associations', 2, 2, false, 0, NULL, false, 0, 1)) x
 WHERE NOT EXISTS (SELECT 1 FROM Accounts a WHERE a.ClientID = -1 AND a.AccountNumber = x.column2);
 INSERT INTO Invoices (ClientID, PayeeType, PayeeID, InvoiceNumber, InvoiceDate, DueDate, PostingDate, Amount, APGLAccountID, PaymentTypeID,
