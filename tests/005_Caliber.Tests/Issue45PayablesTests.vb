@@ -65,6 +65,35 @@ Public Class Issue45PayablesTests
                 End Sub)
     End Sub
 
+    ' Vendor line item codes in New Invoice Entry: a code Willow Creek HOA books for Greenway Landscaping (SaveVendorCodeDetails, as a
+    ' work order's invoice keeps it), typed on a line of the vendor's invoice, fills the line's description, expense account and cost center.
+    <Fact>
+    Public Sub InvoiceEntry_VendorsLineItemCode_FillsTheLine()
+        Dim er As String = ""
+        Dim code = {AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 1, "@VendorID"), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 1, "@ClientID"),
+            AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.VarChar, "MOW", "@Code"), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.VarChar, "Weekly mowing", "@Description"),
+            AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 8, "@ExpenseGLAccountID"), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 1, "@CostCenterID"),
+            AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 1, "@UserID")}
+        Assert.True(mDB.Data.ExecuteSP("[SaveVendorCodeDetails]", code, er), er)
+        Sta.Run(Sub()
+                    Using f As New AP___Invoice_Entry.frmInvoiceEntry(AP___Invoice_Entry.frmInvoiceEntry.EntryType.Invoice, 0, 0, SharedObjects.Globals.gUsr, False, Nothing)
+                        f.Show()
+                        Dim clients = CType(f.GetType().GetProperty("cboClients", Any).GetValue(f), AP___Invoice_Entry.InvoiceEntryGridLookup)
+                        Dim vendors = CType(f.GetType().GetProperty("cboVendors", Any).GetValue(f), AP___Invoice_Entry.InvoiceEntryGridLookup)
+                        Dim methods = CType(f.GetType().GetProperty("cboPaymentMethods", Any).GetValue(f), ControlsLib.BMComboBox)
+                        WaitFor(Function() clients.Properties.DataSource IsNot Nothing)
+                        clients.EditValue = 1
+                        WaitFor(Function() vendors.Properties.DataSource IsNot Nothing)
+                        vendors.EditValue = 1
+                        WaitFor(Function() methods.Text <> "")
+                        Dim view = CType(CType(f.GetType().GetProperty("dgILIS", Any).GetValue(f), ControlsLib.BMDataGridView).MainView, DevExpress.XtraGrid.Views.Grid.GridView)
+                        view.FocusedRowHandle = 0
+                        view.SetRowCellValue(0, view.Columns("Code"), "MOW")
+                        Assert.Equal("Weekly mowing|8|1", view.GetRowCellValue(0, "Description") & "|" & view.GetRowCellValue(0, "Expense GL Account") & "|" & view.GetRowCellValue(0, "Cost Center"))
+                    End Using
+                End Sub)
+    End Sub
+
     ' Memorized invoices (45.2): an invoice memorized from the entry form is listed by the Memorized Invoices window, and
     ' Generate Invoices makes a new invoice of it with its lines.
     <Fact>
