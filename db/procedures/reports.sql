@@ -505,14 +505,14 @@ RETURNS TABLE (ViolationID integer, ViolationNumber varchar, ViolationDate times
   ClientID integer, ClientName varchar, ClientLegalName varchar, ClientCode varchar, ManagerName text, ManagerEmail varchar, MgmtCoName varchar,
   UnitAccountID integer, AccountNumber varchar, UnitID integer, LotNumber integer, UnitNumber varchar, UnitAddress1 varchar, UnitAddress2 varchar,
   UnitCity varchar, UnitState varchar, UnitZip varchar, OwnerName varchar, MailingAddress1 varchar, MailingAddress2 varchar, MailingCity varchar,
-  MailingState varchar, MailingZip varchar, TotalAmountDue numeric, CurrentDate date)
+  MailingState varchar, MailingZip varchar, TotalAmountDue numeric, CurrentDate date, UnitAddress varchar)
 LANGUAGE sql STABLE AS $$
   SELECT v.ViolationID, v.ViolationNumber::varchar, v.ViolationDate::timestamp, v.Description::text, COALESCE(v.RequiredAction, k.RequiredAction)::text,
     kc.CategoryName::varchar, k.ItemName::varchar, v.Status::integer, v.LocX::integer, v.LocY::integer, a.ActionDate::timestamp, a.Action::text,
     p.ClientID, p.ClientName, p.ClientLegalName, p.ClientCode, p.ManagerName, p.ManagerEmail, p.MgmtCoName,
     COALESCE(p.UnitAccountID, v.UnitAccountID), p.AccountNumber, COALESCE(v.UnitID, p.UnitID), p.LotNumber, p.UnitNumber, p.UnitAddress1,
     p.UnitAddress2, p.UnitCity, p.UnitState, p.UnitZip, p.OwnerName, p.MailingAddress1, p.MailingAddress2, p.MailingCity, p.MailingState,
-    p.MailingZip, p.TotalAmountDue, CURRENT_DATE
+    p.MailingZip, p.TotalAmountDue, CURRENT_DATE, p.UnitAddress1
   FROM Violations v
   LEFT JOIN KBItems k ON k.KBItemID = v.KBItemID
   LEFT JOIN KBCategories kc ON kc.KBCatID = COALESCE(v.KBCatID, k.KBCatID)
@@ -530,12 +530,12 @@ RETURNS TABLE (ArchitecturalID integer, ArchitecturalNumber integer, ClientID in
   ManagerName text, ManagerEmail varchar, MgmtCoName varchar, UnitAccountID integer, AccountNumber varchar, UnitID integer, LotNumber integer,
   UnitNumber varchar, UnitAddress1 varchar, UnitAddress2 varchar, UnitCity varchar, UnitState varchar, UnitZip varchar, OwnerName varchar,
   MailingAddress1 varchar, MailingAddress2 varchar, MailingCity varchar, MailingState varchar, MailingZip varchar, TotalAmountDue numeric,
-  CurrentDate date)
+  CurrentDate date, UnitAddress varchar)
 LANGUAGE sql STABLE AS $$
   SELECT ai.ArchitecturalID, ai.ArchitecturalID, COALESCE(p.ClientID, ai.ClientID), p.ClientName, p.ClientLegalName, p.ClientCode, p.ManagerName,
     p.ManagerEmail, p.MgmtCoName, p.UnitAccountID, p.AccountNumber, ai.UnitID, p.LotNumber, p.UnitNumber, p.UnitAddress1, p.UnitAddress2,
     p.UnitCity, p.UnitState, p.UnitZip, p.OwnerName, p.MailingAddress1, p.MailingAddress2, p.MailingCity, p.MailingState, p.MailingZip,
-    p.TotalAmountDue, CURRENT_DATE
+    p.TotalAmountDue, CURRENT_DATE, p.UnitAddress1
   FROM ArchitecturalItems ai
   LEFT JOIN LATERAL (SELECT * FROM rprt_account_print_info(
       (SELECT x.UnitAccountID FROM UnitAccounts x WHERE x.UnitID = ai.UnitID AND NOT x.IsDeleted ORDER BY x.IsCurrent DESC, x.UnitAccountID DESC LIMIT 1),
@@ -552,13 +552,13 @@ RETURNS TABLE (DelinquencyID integer, DelinquencyDate timestamp, DelinquencyDesc
   MgmtCoName varchar, UnitAccountID integer, AccountNumber varchar, CouponAccountNum text, UnitID integer, LotNumber integer, UnitNumber varchar,
   UnitAddress1 varchar, UnitAddress2 varchar, UnitCity varchar, UnitState varchar, UnitZip varchar, OwnerName varchar, FirstName1 varchar,
   LastName1 varchar, InCareOf varchar, MailingUnitNumber varchar, MailingAddress1 varchar, MailingAddress2 varchar, MailingCity varchar,
-  MailingState varchar, MailingZip varchar, MailingCountry varchar, TotalAmountDue numeric, AsOfDate timestamp, CurrentDate date)
+  MailingState varchar, MailingZip varchar, MailingCountry varchar, TotalAmountDue numeric, AsOfDate timestamp, CurrentDate date, UnitAddress varchar)
 LANGUAGE sql STABLE AS $$
   SELECT d.DelinquencyID, d.DelinquencyDate::timestamp, d.Description::text, d.StageID, a.ActionDate::timestamp, a.Action::text,
     COALESCE(a.FeeAmount, d.FeeAmount)::numeric, p.ClientID, p.ClientName, p.ClientLegalName, p.ClientCode, p.ManagerName, p.ManagerEmail,
     p.MgmtCoName, p.UnitAccountID, p.AccountNumber, p.CouponAccountNum, p.UnitID, p.LotNumber, p.UnitNumber, p.UnitAddress1, p.UnitAddress2,
     p.UnitCity, p.UnitState, p.UnitZip, p.OwnerName, p.FirstName1, p.LastName1, p.InCareOf, p.MailingUnitNumber, p.MailingAddress1,
-    p.MailingAddress2, p.MailingCity, p.MailingState, p.MailingZip, p.MailingCountry, p.TotalAmountDue, $3, CURRENT_DATE
+    p.MailingAddress2, p.MailingCity, p.MailingState, p.MailingZip, p.MailingCountry, p.TotalAmountDue, $3, CURRENT_DATE, p.UnitAddress1
   FROM Delinquencies d
   LEFT JOIN DelinquencyActions a ON a.DelinquencyActionID = $2 AND a.DelinquencyID = d.DelinquencyID
   CROSS JOIN LATERAL rprt_account_print_info(d.UnitAccountID, $3, NULLIF($4, 0)) p
