@@ -1426,7 +1426,7 @@ RETURNS TABLE (ReadyToPrint boolean, AttentionRequired integer, ArchitecturalID 
   RequestType varchar, StatusText text, ProcessStartDate timestamp, AccountNumber varchar, LotNumber integer, Homeowner text, StageID integer,
   StageCode varchar, StageName varchar, Address varchar, GroupName varchar, ClientName varchar, NextActionDate timestamp, UnitNumber varchar,
   ApplicationNumber text, MostRecentNote text, AllNotes text, CanPrint boolean, StepTemplateIDs text, Vendor varchar, PrimaryStatus integer,
-  CreatedByType integer, ClientID integer, GroupID integer, UnitID integer, UnitAccountID integer)
+  CreatedByType integer, ClientID integer, GroupID integer, UnitID integer, UnitAccountID integer, TAcctID integer, Status integer, VendorID integer)
 LANGUAGE sql STABLE AS $$
   SELECT false, CASE WHEN d.PrimaryStatus = -1 AND d.NextActionDate <= now()::timestamp THEN 1 ELSE 0 END, d.ArchitecturalID, d.ProcessID,
     d.ProcessName, d.RequestTypeID, d.RequestType, d.StatusText, d.ProcessStartDate, d.AccountNumber, d.LotNumber,
@@ -1437,7 +1437,7 @@ LANGUAGE sql STABLE AS $$
     (SELECT string_agg(n.Note::text, E'\n' ORDER BY n.NoteDate, n.NoteID) FROM Notes n WHERE n.RefType = 417 AND n.RefID = d.ArchitecturalID AND NOT n.IsDeleted),
     EXISTS (SELECT 1 FROM ArcSteps s WHERE s.StageID = d.StageID AND s.SendLetter AND NOT s.IsDeleted),
     (SELECT string_agg(s.TemplateID::text, ',' ORDER BY s.DisplayOrder) FROM ArcSteps s WHERE s.StageID = d.StageID AND s.SendLetter AND NOT s.IsDeleted),
-    d.Vendor, d.PrimaryStatus, d.CreatedByType, d.ClientID, d.GroupID, d.UnitID, d.UnitAccountID
+    d.Vendor, d.PrimaryStatus, d.CreatedByType, d.ClientID, d.GroupID, d.UnitID, d.UnitAccountID, d.TAcctID, d.Status, d.VendorID
   FROM ArchitecturalItemDetail d
   WHERE NOT d.IsDeleted
     AND (coalesce($1, 0) = 0 OR d.UnitID = $1) AND (coalesce($2, 0) = 0 OR d.UnitAccountID = $2)
