@@ -1904,7 +1904,7 @@ Public Class Enums
         Brisk = 4
         ' Names the 005 (Caliber) files use.
         EmailNotificationOnly = 5
-        [Print] = 6
+        [Print] = Mail
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
         Printer = [Print]
         Coding = 7
@@ -2927,7 +2927,7 @@ Public Class Enums
         PrintTemplates = Template
         Arc = Architectural
         ArcStep = ArchitecturalStage
-        Arcitem = UnitArchitectural
+        Arcitem = Architectural
         CoverSheet = ReportCoverSheet
         Escrow_Document_Template = EscrowDocument
         Homeowner = Contact

@@ -2432,16 +2432,20 @@ END $$;
 
 -- ArchitecturalProcessing: "EXEC GetArchitecturalLetterRecipients <UnitAccountID>" -> the account's owners who get its letters, each
 -- with how (DeliveryMethod 1 mail, 2 e-mail, 3 both: the contact's mailing matrix setting for the architectural correspondence, mail
--- where none is set) and the address an e-mail goes to.
+-- where none is set), the address an e-mail goes to and the name and mailing address a letter is printed for.
 CREATE OR REPLACE FUNCTION GetArchitecturalLetterRecipients(p_UnitAccountID integer)
-RETURNS TABLE (ContactID integer, DisplayName varchar, DeliveryMethod integer, RecipientEmail varchar)
+RETURNS TABLE (ContactID integer, DisplayName varchar, DeliveryMethod integer, RecipientEmail varchar, Recipient varchar, InCareOf varchar,
+  MailingUnitNumber varchar, MailingAddress1 varchar, MailingAddress2 varchar, MailingCity varchar, MailingState varchar, MailingZip varchar,
+  MailingCountry varchar)
 LANGUAGE sql STABLE AS $$
   SELECT c.ContactID, c.DisplayName::varchar,
     coalesce((SELECT CASE WHEN s.Mail AND s.Email THEN 3 WHEN s.Email THEN 2 WHEN s.Mail THEN 1 ELSE 0 END
               FROM MailingMatrixItems i JOIN MailingMatrixSettings s ON s.MailingMatrixID = i.MailingMatrixID AND s.UserType = 0 AND s.RefID = c.ContactID
               WHERE NOT i.IsDeleted AND i.UserType = 0 AND i.Correspondence ILIKE 'architectural%' ORDER BY i.MailingMatrixID LIMIT 1), 1),
-    coalesce(nullif(trim(c.Email1), ''), nullif(trim(c.Email), ''))::varchar
+    coalesce(nullif(trim(c.Email1), ''), nullif(trim(c.Email), ''))::varchar, r.Recipient, r.InCareOf, r.MailingUnitNumber, r.MailingAddress1,
+    r.MailingAddress2, r.MailingCity, r.MailingState, r.MailingZip, r.MailingCountry
   FROM UnitAccountContactDetail c
+  LEFT JOIN LATERAL (SELECT * FROM rprt_letter_recipients($1) x WHERE x.ContactID = c.ContactID LIMIT 1) r ON true
   WHERE c.LinkUnitAccountID = $1 AND NOT c.IsDeleted AND (c.IsOwner OR c.IsPrimary)
   ORDER BY c.IsPrimary DESC, c.ContactID
 $$;
