@@ -42,7 +42,7 @@ namespace Microsoft.Office.Interop.Word
         public void SaveAs(object FileName, object FileFormat = null) { SaveAs2(FileName, FileFormat); Saved = true; }
         public Tables Tables { get; } = new Tables();
         public InlineShapes InlineShapes => new InlineShapes(this);
-        /// <summary>Printing in the background or not: either way it needs Word.</summary>
+        /// <summary>Printing in the background or not: either way the document is printed as PrintOut() does.</summary>
         public void PrintOut(object Background) => PrintOut();
     }
 

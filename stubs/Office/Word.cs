@@ -2,6 +2,7 @@
 // Only the members the project's files call. A document made from a file keeps that file's bytes;
 // SaveAs2 writes them to the new path. Export to PDF writes the document's text (an RTF file read by
 // WinForms' RichTextBox, else the text typed into it) as plain text lines, with PDFsharp; XPS needs Word.
+// Printing hands that PDF to the system's print command (lp).
 using System;
 using System.Collections.Generic;
 using System.IO;
@@ -83,7 +84,21 @@ namespace Microsoft.Office.Interop.Word
         public Window ActiveWindow { get; } = new Window();
         public MailMerge MailMerge { get; } = new MailMerge();
         public Fields Fields { get; } = new Fields();
-        public void PrintOut() { throw new NotSupportedException("Printing a Word document needs Microsoft Word."); }
+        /// <summary>Prints the document exported as PDF through the system's print command (lp), on the application's ActivePrinter (the default printer when none).</summary>
+        public void PrintOut()
+        {
+            var pdf = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") + ".pdf");
+            ExportAsFixedFormat(pdf, WdExportFormat.wdExportFormatPDF);
+            var printer = Application.ActivePrinter;
+            var psi = new System.Diagnostics.ProcessStartInfo("lp", (string.IsNullOrEmpty(printer) ? "" : "-d \"" + printer + "\" ") + "\"" + pdf + "\"")
+            { UseShellExecute = false, RedirectStandardError = true };
+            using (var p = System.Diagnostics.Process.Start(psi))
+            {
+                p.WaitForExit();
+                File.Delete(pdf);
+                if (p.ExitCode != 0) throw new InvalidOperationException(p.StandardError.ReadToEnd());
+            }
+        }
         /// <summary>The document's bookmarks; this stand-in reads no document structure, so a document made from a file has none.</summary>
         public Bookmarks Bookmarks { get; } = new Bookmarks();
         public void SaveAs2(object FileName, object FileFormat = null)
