@@ -5,6 +5,12 @@ Partial Class frmStatus
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()>
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        ' Closed and disposed inside its own ShowDialog (by the work's completion), the form is disposed once the dialog
+        ' has returned: under Mono a modal loop whose form was destroyed never ends.
+        If disposing AndAlso Modal Then
+            AddHandler Application.Idle, AddressOf DisposeAfterDialog
+            Return
+        End If
         Try
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()

@@ -107,6 +107,12 @@ Public Class frmStatus
 
 #End Region
 
+    Private Sub DisposeAfterDialog(sender As Object, e As EventArgs)
+        If Modal Then Return
+        RemoveHandler Application.Idle, AddressOf DisposeAfterDialog
+        Dispose()
+    End Sub
+
     Public Sub SetMessage(ByVal message As String)
         lblMessage.Text = message & IIf(mShowPleaseWait, vbCrLf & vbCrLf & "Please wait...", "")
         ' Repaints now so the new text appears before control returns to the message loop.
