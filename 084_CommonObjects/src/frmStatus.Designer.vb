@@ -6,7 +6,8 @@ Partial Class frmStatus
     <System.Diagnostics.DebuggerNonUserCode()>
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         ' Closed and disposed inside its own ShowDialog (by the work's completion), the form is disposed once the dialog
-        ' has returned: under Mono a modal loop whose form was destroyed never ends.
+        ' has returned: under Mono a modal loop whose form was destroyed never ends once the completion pumps messages
+        ' (DoEvents, a check viewer), and later drop-downs ask the disposed form for its handle.
         If disposing AndAlso Modal Then
             AddHandler Application.Idle, AddressOf DisposeAfterDialog
             Return
