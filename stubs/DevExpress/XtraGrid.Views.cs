@@ -1229,7 +1229,8 @@ namespace DevExpress.XtraGrid.Views.Grid
                 EndUpdate();
                 c.SortOrder = order;
             };
-            g.MouseDown += (s, e) => { RaiseMouseDown(e); grid.RaiseMouse(e, true); };
+            // as the suite's grid, a click takes the keyboard focus (Mono's grid doesn't when it lost it to another control)
+            g.MouseDown += (s, e) => { if (!g.Focused) g.Focus(); RaiseMouseDown(e); grid.RaiseMouse(e, true); };
             g.MouseUp += (s, e) => { RaiseMouseUp(e); grid.RaiseMouse(e, false); };
             g.MouseMove += (s, e) => RaiseMouseMove(e);
             g.Click += (s, e) => RaiseClick(e);
