@@ -1657,12 +1657,14 @@ CREATE TABLE IF NOT EXISTS ACHDefinitions (
   Name varchar(100),
   ContactID integer NOT NULL DEFAULT 0,
   AccountType integer NOT NULL DEFAULT 0,
-  RoutingNumber varchar(20), AccountNumber varchar(50), BankName varchar(100),
+  RoutingNumber varchar(50), AccountNumber varchar(50), BankName varchar(100),
   IsApiUser boolean NOT NULL DEFAULT false, UserName varchar(100),
   IsActive boolean NOT NULL DEFAULT true,
   CreatedBy integer, DateCreated timestamp DEFAULT LOCALTIMESTAMP, LastModified timestamp, ModifiedBy integer,
   IsDeleted boolean NOT NULL DEFAULT false
 );
+-- ACHDefinition.Save stores the routing number encrypted (@RoutingNumber, 50 long).
+ALTER TABLE ACHDefinitions ALTER COLUMN RoutingNumber TYPE varchar(50);
 CREATE TABLE IF NOT EXISTS ACHPaymentPlans (
   ACHPaymentPlanID serial PRIMARY KEY,
   UnitAccountID integer NOT NULL,
