@@ -152,7 +152,10 @@ Public Class MiniGlobals
 
             'add the following code so that windows installed fonts are available to code
             Dim numFonts As Integer = 1
-            AddFontMemResourceEx(buffer, data.Length, 0, numFonts)
+            Try ' GDI's own call: where gdi32 lacks it (Mono), the font stays in the private collection alone
+                AddFontMemResourceEx(buffer, data.Length, 0, numFonts)
+            Catch ex As TypeLoadException
+            End Try
             System.Runtime.InteropServices.Marshal.FreeHGlobal(buffer)
         Next
         Return pfc
