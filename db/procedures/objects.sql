@@ -1777,9 +1777,15 @@ LANGUAGE sql STABLE AS $$
 $$;
 
 -- CouponSetting.LoadLayoutItems: "EXEC LoadCouponLayoutItems <CouponSettingID>".
-CREATE OR REPLACE FUNCTION LoadCouponLayoutItems(p_CouponSettingID integer) RETURNS SETOF CouponLayoutItems
+DROP FUNCTION IF EXISTS LoadCouponLayoutItems(integer);
+CREATE OR REPLACE FUNCTION LoadCouponLayoutItems(p_CouponSettingID integer)
+RETURNS TABLE (CouponLayoutID integer, CouponSettingID integer, ItemType integer, LocX integer, LocY integer, Show boolean, LabelText text,
+               DataText text, LabelFontName varchar, LabelFontSize real, LabelFontStyle integer, DataFontName varchar, DataFontSize real,
+               DataFontStyle integer, Justified integer, LineSpacing integer, FromBottom real, FromBottomUnits integer, ItemTag varchar)
 LANGUAGE sql STABLE AS $$
-  SELECT * FROM CouponLayoutItems c WHERE c.CouponSettingID = $1 AND NOT c.IsDeleted ORDER BY c.CouponLayoutID
+  SELECT c.CouponLayoutID, c.CouponSettingID, c.ItemType, c.LocX, c.LocY, c.Show, c.LabelText, c.DataText, c.LabelFontFamily, c.LabelFontSize,
+         c.LabelFontStyle, c.DataFontFamily, c.DataFontSize, c.DataFontStyle, c.Justified, c.LineSpacing, c.FromBottom, c.FromBottomUnits, c.ItemTag
+  FROM CouponLayoutItems c WHERE c.CouponSettingID = $1 AND NOT c.IsDeleted ORDER BY c.CouponLayoutID
 $$;
 
 -- frmCustomOutputs, Globals: "LoadCustomFileOutputs" (@OutputType) -> the custom file formats of the kind.
