@@ -25,7 +25,7 @@ if [ -z "${SENDGRID_HOST:-}" ]; then
 fi
 
 # The print queue, a device this machine lacks (Debian's cups and printer-driver-cups-pdf): cupsd on localhost at
-# CALIBER_CUPS_PORT (6310), from a config folder of its own, with one queue, Caliber-PDF, the default printer, that
+# CALIBER_CUPS_PORT (6310), from a config folder of its own, with one queue, CaliberPDF, the default printer, that
 # writes each print job as a PDF file into $appdata/printed. cups-pdf reads its settings from /etc/cups only, so
 # cupsd runs in a mount namespace of its own that sees the folder's cups-pdf.conf there (root, as cups-pdf needs).
 if [ -z "${CUPS_SERVER:-}" ] && command -v cupsd >/dev/null; then
@@ -38,8 +38,8 @@ if [ -z "${CUPS_SERVER:-}" ] && command -v cupsd >/dev/null; then
   sed -i "s|^Out .*|Out $appdata/printed|" "$cups/cups-pdf.conf"
   run cups.log unshare -m sh -c 'mount --bind "$1/cups-pdf.conf" /etc/cups/cups-pdf.conf && exec cupsd -f -c "$1/cupsd.conf" -s "$1/cups-files.conf"' sh "$cups"
   for _ in $(seq 50); do lpstat -h "$cups/cups.sock" -r 2>/dev/null | grep -q "is running" && break; sleep 0.2; done
-  lpadmin -h "$cups/cups.sock" -p Caliber-PDF -E -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd -o PageSize=Letter >>"$appdata/cups.log" 2>&1
-  lpadmin -h "$cups/cups.sock" -d Caliber-PDF >>"$appdata/cups.log" 2>&1
+  lpadmin -h "$cups/cups.sock" -p CaliberPDF -E -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd -o PageSize=Letter >>"$appdata/cups.log" 2>&1
+  lpadmin -h "$cups/cups.sock" -d CaliberPDF >>"$appdata/cups.log" 2>&1
   echo "export CUPS_SERVER=localhost:$port"
 fi
 

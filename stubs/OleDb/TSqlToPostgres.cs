@@ -8,7 +8,7 @@
 //   ISNULL(a, b) -> tsql_isnull(a, b) (db/schema.sql; COALESCE that also takes a bit and 1/0);
 //   LEN( -> length(; SET XACT_ABORT/NOCOUNT ON|OFF -> dropped; @@IDENTITY and SCOPE_IDENTITY() -> lastval(); CONVERT(type, x[, style]) ->
 //   CAST(x AS type) (a date style to text through to_char); SELECT [DISTINCT] TOP n ... -> SELECT ... LIMIT n;
-//   EXEC name a, @p = b -> SELECT * FROM name(a, p => b), also a text that starts with a bare (or bracketed)
+//   EXEC name a, @p = b -> SELECT * FROM name(a, p => b) (a bare word argument as a string), also a text that starts with a bare (or bracketed)
 //   procedure name (an argument that is a time alone, '12:00:00 AM', as the time of 1900-01-01); an argument for a boolean parameter -> (a)::boolean (a bit takes 1/0). A procedure that the database does not hold fails the call as SQL Server does
 //   (OleDbException "Could not find stored procedure 'Name'.").
 using System;
@@ -380,6 +380,10 @@ namespace System.Data.OleDb
                         var p = sig[f].Text.TrimStart('@').ToLowerInvariant();
                         parts.Add(p + " => " + Bit(overloads, count, -1, p, TimeAlone(string.Concat(sig.Skip(eq + 1).Select(y => y.Text)).Trim())));
                     }
+                    else if (sig.Count(y => y.Kind != K.Space) == 1 && sig[f].Kind == K.Word && !new[] { "NULL", "DEFAULT", "TRUE", "FALSE" }.Any(sig[f].Is)
+                             && !sig[f].Text.StartsWith("CURRENT_", StringComparison.OrdinalIgnoreCase))
+                        // A bare word as an argument is a string to SQL Server (EXEC GetPrinterAdjustments 3, LaserJet).
+                        parts.Add(Bit(overloads, count, parts.Count, null, "'" + sig[f].Text + "'"));
                     else
                         parts.Add(Bit(overloads, count, parts.Count, null, TimeAlone(string.Concat(sig.Select(y => y.Text)).Trim())));
                 }

@@ -121,6 +121,19 @@ Public Class Issue40PrintTests
         Next
     End Sub
 
+    ' Coupon Layouts opens with the queue as its printer, and the printer's saved offsets load (the form names the
+    ' printer unquoted in its SQL, as SQL Server takes a bare word).
+    <Fact>
+    Public Sub CouponLayouts_OpenWithTheQueueAsPrinter()
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmCouponLayout
+                        f.Show()
+                        Assert.Equal("CaliberPDF", CStr(f.cboPrinters.SelectedItem))
+                        Assert.Equal(0D, f.nudUpDown.Value)
+                    End Using
+                End Sub)
+    End Sub
+
     ' Check Layouts > Test Print: the layout form lists the queue as the default printer, and the test check lands
     ' as a one-page PDF holding the drawn check.
     <Fact>
@@ -129,7 +142,7 @@ Public Class Issue40PrintTests
                     Using f As New Caliber.frmCheckLayout, answerer As New Timer With {.Interval = 300, .Enabled = True}
                         AddHandler answerer.Tick, Sub() Answer()
                         f.Show()
-                        Assert.Equal("Caliber-PDF", CStr(f.cboPrinters.SelectedItem))
+                        Assert.Equal("CaliberPDF", CStr(f.cboPrinters.SelectedItem))
                         f.btnTest.PerformClick()
                     End Using
                 End Sub)
