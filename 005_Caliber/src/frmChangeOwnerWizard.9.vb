@@ -384,7 +384,7 @@ Partial Public Class frmChangeOwnerWizard
         End If
     End Sub
 
-    Private Sub ViolationSaved()
+    Private Sub ViolationSaved(ar As ArrayList)
         ' The unit's color bitmask is recomputed before the compliance grids are reloaded.
         mExistingUnit.UpdateColorBitmask(0)
         LoadCompliance()

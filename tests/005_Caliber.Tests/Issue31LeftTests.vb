@@ -119,8 +119,9 @@ Public Class Issue31LeftTests
                         Invoke(f, "LoadMaintenance")
                         Dim rows = CType(Member(f, "dgOldMaintenance"), DataGridView).Rows.Cast(Of DataGridViewRow)()
                         Assert.Equal({"WO-1001|Lawn not mowed|Past Due"}, rows.Select(Function(r) r.Cells(1).Value & "|" & r.Cells(2).Value & "|" & r.Cells(3).Value).ToArray())
-                        ' Closed as the user closes it: the wizard leaves the shared ViolationSaved event (FormClosed).
-                        Invoke(f, "frmChangeOwnerWizard_FormClosed", f, New FormClosedEventArgs(CloseReason.UserClosing))
+                        ' Shown and closed as the user closes it: the wizard leaves the shared ViolationSaved event (FormClosed).
+                        f.Show()
+                        f.Close()
                     End Using
                 End Sub)
     End Sub
