@@ -24,36 +24,65 @@ Public Class Issue31ProcTests
         Return CType(If(f IsNot Nothing, f.GetValue(target), target.GetType().GetProperty(name, Any).GetValue(target)), T)
     End Function
 
-    ' Maintenance viewer, Run Bulk Print on a work order whose notice waits to print: the batch print overrides the
-    ' company set (the batch option off, at most 12 letters a batch) reach the viewer and its Bulk Print Options.
+    ' Templates: the Welcome Letter is made a work order template too (its Work Order usage ticked, Save). Maintenance
+    ' viewer: WO-1002 opened, its letter set to print (Print ticked, Save and Close), then in Bulk Print mode Run Bulk
+    ' Print on it: the batch print overrides the company set (the batch option off, at most 12 letters a batch) reach
+    ' the viewer and its Bulk Print Options.
     <Fact>
     Public Sub MaintenanceBulkPrint_TakesTheBatchPrintOverrides()
-        Dim er As String = "", showBatch As Boolean = True
-        Assert.True(mDB.Data.ExecuteSQL("INSERT INTO Settings (SettingName, SettingValue) VALUES ('OverrideViolationBulkPrint', '1'), ('ViolationBulkPrintBatchMax', '12');" &
-            "INSERT INTO ProblemActions (ProblemID, Action, ActionType, TemplateID, TemplateName, ActionDate, Author, Printed) SELECT p.ProblemID, 'Notice', 0, t.TemplateID, t.Name, LOCALTIMESTAMP, 'Maria Lopez', false " &
-            "FROM MaintenanceProblems p, Templates t WHERE p.WorkOrderNumber = 'WO-1001' AND t.Name = 'Welcome Letter'", er), er)
+        Dim er As String = "", showBatch As Boolean = True, viewing As Boolean = False
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "Welcome1")
+        Assert.True(mDB.Data.Login(er), er) ' the manager signed in, with the role's rights (Manage Templates)
+        Assert.True(mDB.Data.ExecuteSQL("INSERT INTO Settings (SettingName, SettingValue) VALUES ('OverrideViolationBulkPrint', '1'), ('ViolationBulkPrintBatchMax', '12')", er), er)
         Caliber.Globals.gUserSettingsPath = IO.Path.GetTempPath()
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+        Caliber.Globals.gCore.LoadStubs() ' the portfolio's objects and the company, as the program loads them at its start
+        Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
         Sta.Run(Sub()
-                    Caliber.Globals.fMain = New Caliber.frmMain()
-                    Using tv As New Caliber.frmDXMainTreeView(), host As New Form(), closer As New Timer With {.Interval = 300, .Enabled = True},
-                          v As New Caliber.frmDXMaintenanceViewer()
+                    Using closer As New Timer With {.Interval = 300, .Enabled = True}
                         AddHandler closer.Tick, Sub()
-                                                    Array.ForEach(Application.OpenForms.OfType(Of Common_Objects.frmStatus)().Where(Function(d) d.Visible).ToArray(), Sub(d) d.Close())
+                                                    ' The template's save closes its own status window when its worker ends; the viewer's are closed.
+                                                    If viewing Then Array.ForEach(Application.OpenForms.OfType(Of Common_Objects.frmStatus)().Where(Function(d) d.Visible).ToArray(), Sub(d) d.Close())
                                                     For Each d In Application.OpenForms.OfType(Of Caliber.frmBulkPrintFilter)().ToArray()
                                                         showBatch = Field(Of Boolean)(d, "bShowPrintBatch") : d.Close()
                                                     Next
+                                                    Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible AndAlso f.Modal AndAlso TypeOf f IsNot Common_Objects.frmStatus).ToList().ForEach(Sub(f) f.Close())
                                                 End Sub
-                        tv.uAdmin = New Caliber.ucAdmin() With {.fTV = tv}
-                        GetType(Caliber.frmMain).GetProperty("mAdmin", Any).SetValue(Caliber.Globals.fMain, tv.uAdmin)
-                        host.Controls.Add(v)
-                        host.Show()
-                        GetType(Caliber.frmDXMaintenanceViewer).GetMethod("tsbReload_Click", Any).Invoke(v, {Nothing, EventArgs.Empty})
-                        Dim gv = Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(v, "gvMain")
-                        Enumerable.Range(0, gv.RowCount).Select(Function(i) gv.GetDataRow(i)).Single(Function(r) CStr(r("WorkOrderNumber")) = "WO-1001")("colPrint") = True
-                        GetType(Caliber.frmDXMaintenanceViewer).GetMethod("tsbRunBulkPrint_Click", Any).Invoke(v, {Nothing, EventArgs.Empty})
-                        Assert.False(showBatch)
-                        Assert.Equal(12, Field(Of Integer)(v, "mMaxPrintJobItemCount"))
+                        Using t As New Caliber.frmTemplatesCE()
+                            t.Show()
+                            Dim tree = Field(Of ControlsLib.DJTreeView)(t, "tvMain")
+                            Dim group = tree.Nodes.First(Function(n) CStr(n.GetValue(0)) = "Miscellaneous Letters")
+                            group.Expand(False)
+                            tree.SelectedNode = group.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().First(Function(n) CStr(n.GetValue(0)) = "Welcome Letter")
+                            Dim usage = Field(Of ControlsLib.TGCheckedListBox)(t, "clstUsage")
+                            usage.SetItemChecked(Enumerable.Range(0, usage.Items.Count).Single(Function(i) CType(usage.Items(i), Common_Objects.ListItem).Text = "Work Order"), True)
+                            t.btnSave.PerformClick()
+                        End Using
+                        viewing = True
+                        Caliber.Globals.fMain = New Caliber.frmMain()
+                        Using tv As New Caliber.frmDXMainTreeView(), host As New Form(), v As New Caliber.frmDXMaintenanceViewer()
+                            tv.uAdmin = New Caliber.ucAdmin() With {.fTV = tv}
+                            GetType(Caliber.frmMain).GetProperty("mAdmin", Any).SetValue(Caliber.Globals.fMain, tv.uAdmin)
+                            host.Controls.Add(v)
+                            host.Show()
+                            Dim reload = Field(Of DevExpress.XtraBars.BarItem)(v, "tsbReload")
+                            reload.PerformClick()
+                            Dim gv = Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(v, "gvMain")
+                            Dim wo = Function() Enumerable.Range(0, gv.RowCount).Single(Function(i) CStr(gv.GetDataRow(i)("WorkOrderNumber")) = "WO-1002")
+                            gv.SelectRow(wo())
+                            Field(Of DevExpress.XtraBars.BarItem)(v, "tsbEdit").PerformClick()
+                            Using p = Application.OpenForms.OfType(Of Caliber.frmProblem)().Single()
+                                p.cboTemplates.SelectedItem = p.cboTemplates.Items.Cast(Of Common_Objects.Template)().Single(Function(x) x.Name = "Welcome Letter")
+                                p.chkPrint.Checked = True
+                                p.btnSaveAndClose.PerformClick()
+                            End Using
+                            reload.PerformClick()
+                            Field(Of DevExpress.XtraBars.BarItem)(v, "tsbBulkPrint").PerformClick()
+                            gv.GetDataRow(wo())("colPrint") = True
+                            Field(Of DevExpress.XtraBars.BarItem)(v, "tsbRunBulkPrint").PerformClick()
+                            Assert.False(showBatch)
+                            Assert.Equal(12, Field(Of Integer)(v, "mMaxPrintJobItemCount"))
+                        End Using
                     End Using
                 End Sub)
     End Sub
@@ -92,41 +121,52 @@ Public Class Issue31ProcTests
         Assert.Equal(Today, CDate(posted("PostingDate")).Date)
     End Sub
 
-    ' Violation viewer in bulk print mode, Run Bulk Print on two violations whose courtesy letter waits: the options
+    ' Violation viewer in bulk print mode, Run Bulk Print on a violation whose notice the user queued (its manual action): the options
     ' dialog takes the batch print overrides, and its Continue keeps the options the viewer prints with.
     <Fact>
     Public Sub ViolationBulkPrint_TakesTheOverridesAndKeepsTheOptions()
         Dim er As String = "", showBatch As Boolean = True
-        Assert.True(mDB.Data.ExecuteSQL("INSERT INTO Settings (SettingName, SettingValue) VALUES ('OverrideViolationBulkPrint', '1'), ('ViolationBulkPrintBatchMax', '12');" &
-            "UPDATE Violations SET Status = 0 WHERE ViolationNumber = 'V-2002';" &
-            "INSERT INTO ViolationActions (ViolationID, ActionType, Action, TemplateID, TemplateName, ActionDate, Author, Printed) SELECT v.ViolationID, 0, 'Courtesy letter', t.TemplateID, t.Name, LOCALTIMESTAMP, 'Maria Lopez', false " &
-            "FROM Violations v, Templates t WHERE v.ViolationNumber IN ('V-2001', 'V-2002') AND t.Name = 'Fence Violation Notice'", er), er)
+        Assert.True(mDB.Data.ExecuteSQL("INSERT INTO Settings (SettingName, SettingValue) VALUES ('OverrideViolationBulkPrint', '1'), ('ViolationBulkPrintBatchMax', '12')", er), er)
         Caliber.Globals.gUserSettingsPath = IO.Path.Combine(IO.Path.GetTempPath(), "issue31-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
         IO.Directory.CreateDirectory(Caliber.Globals.gUserSettingsPath)
         AlmeVo.Globals.gUserSettingsPath = Caliber.Globals.gUserSettingsPath ' the viewer's own settings (vset.bin) start unsaved too
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+        Caliber.Globals.gCore.LoadStubs() ' the portfolio's objects and the company, as the program loads them at its start
+        Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
         Sta.Run(Sub()
                     Caliber.Globals.fMain = New Caliber.frmMain()
                     Using tv As New Caliber.frmDXMainTreeView(), host As New Form(), closer As New Timer With {.Interval = 300, .Enabled = True},
                           v As New Caliber.frmDXViolationViewer()
                         AddHandler closer.Tick, Sub()
+                                                    ' The manual action: send the fence notice (its letter not now).
+                                                    For Each a In Application.OpenForms.OfType(Of Caliber.frmAction)().Where(Function(d) d.Visible AndAlso d.Tag Is Nothing).ToArray()
+                                                        a.Tag = "answered"
+                                                        a.chkSendLetter.Checked = True
+                                                        a.cboTemplates.SelectedItem = a.cboTemplates.Items.Cast(Of Common_Objects.Template)().First(Function(t) t.Name = "Fence Violation Notice")
+                                                        a.BeginInvoke(New Action(AddressOf a.btnSave.PerformClick))
+                                                    Next
                                                     For Each d In Application.OpenForms.OfType(Of Caliber.frmBulkPrintFilter)().ToArray()
                                                         showBatch = Field(Of Boolean)(d, "bShowPrintBatch")
                                                         GetType(Caliber.frmBulkPrintFilter).GetMethod("btnContinue_Click", Any).Invoke(d, {Nothing, EventArgs.Empty})
                                                     Next
-                                                    Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal OrElse TypeOf f Is Common_Objects.frmStatus).ToList().ForEach(Sub(f) f.Close())
+                                                    Application.OpenForms.Cast(Of Form)().Where(Function(f) (f.Modal AndAlso TypeOf f IsNot Caliber.frmAction) OrElse TypeOf f Is Common_Objects.frmStatus).ToList().ForEach(Sub(f) f.Close())
                                                 End Sub
                         tv.uAdmin = New Caliber.ucAdmin() With {.fTV = tv}
                         GetType(Caliber.frmMain).GetProperty("mAdmin", Any).SetValue(Caliber.Globals.fMain, tv.uAdmin)
                         host.Controls.Add(v)
                         host.Show()
                         Field(Of DevExpress.XtraBars.BarItem)(v, "tsbReload").PerformClick()
+                        Dim gv = Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(v, "gvMain")
+                        ' V-2001 opened from the viewer: its next action "[Manual Action]" queues the fence notice to print.
+                        gv.SelectRow(Enumerable.Range(0, gv.RowCount).Single(Function(i) CStr(gv.GetDataRow(i)("ViolationNumber")) = "V-2001"))
+                        Field(Of DevExpress.XtraBars.BarItem)(v, "tsbEdit").PerformClick()
+                        Using fv = Application.OpenForms.OfType(Of Caliber.frmViolation)().Single()
+                            Field(Of ControlsLib.BMComboBox)(fv, "cboNextActions").SelectedItem = "[Manual Action]"
+                        End Using
+                        Field(Of DevExpress.XtraBars.BarItem)(v, "tsbReload").PerformClick()
                         Field(Of DevExpress.XtraBars.BarItem)(v, "tsbBulkPrint").PerformClick()
                         Assert.True(v.vs.BulkPrintMode)
-                        Dim gv = Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(v, "gvMain")
-                        For Each r In Enumerable.Range(0, gv.RowCount).Select(Function(i) gv.GetDataRow(i)).Where(Function(x) {"V-2001", "V-2002"}.Contains(CStr(x("ViolationNumber"))))
-                            r("colPrint") = True
-                        Next
+                        Enumerable.Range(0, gv.RowCount).Select(Function(i) gv.GetDataRow(i)).Single(Function(x) CStr(x("ViolationNumber")) = "V-2001")("colPrint") = True
                         Field(Of DevExpress.XtraBars.BarItem)(v, "tsbRunBulkPrint").PerformClick()
                         Assert.False(showBatch)
                         Assert.Equal(12, Field(Of Integer)(v, "mMaxPrintJobItemCount"))
