@@ -156,14 +156,15 @@ Public Class Issue31WorkQueueTests
         Assert.All(docs, Sub(d) Assert.Equal(1, d.CreatedBy))
     End Sub
 
-    ' New work order (frmProblem.LoadVendors, the form given its association): the association's vendors are offered.
+    ' New work order (the maintenance viewer's New opens frmProblem given the current association; its load lists the
+    ' association's vendors): the association's vendors are offered.
     <Fact>
     Public Sub NewWorkOrder_OffersTheAssociationsVendors()
         Dim client As New Common_Objects.Client(Caliber.Globals.DT.ConnectionString, Caliber.Globals.DT.URL, Caliber.Globals.DT.ConnectionType, 1) With {.ClientID = 1}
+        Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr) ' the company, as the program loads it at its start
         Sta.Run(Sub()
-                    Using f As New frmProblem()
-                        f.Client = client
-                        f.GetType().GetMethod("LoadVendors", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+                    Using f As New frmProblem() With {.Client = client}
+                        f.Show()
                         Assert.Equal({"Greenway Landscaping"}, client.Vendors.Cast(Of ClientVendor).Select(Function(v) v.CompanyName).ToArray())
                     End Using
                 End Sub)
