@@ -220,32 +220,37 @@ Public Class Issue46EnumTests
                 End Sub)
         Assert.True(shown)
     End Sub
-    ' Point 7. Pay Selected Invoices (frmInvoicePayments, Make Payments) for GL-1002 when its invoice
-    ' is paid through Veltalix: the payment is saved as a Veltalix payment, not printed as a check.
+    ' Point 7. Pay Selected Invoices (the Invoice Viewer, filter Ready to Pay, GL-1002 ticked; Make Payments in Pending
+    ' Invoice Payments) when GL-1002 is paid through Veltalix: the payment is saved as a Veltalix payment, not printed as a check.
     <Fact>
     Public Sub AVeltalixInvoicePayment_IsNotPrintedAsACheck()
-        Dim er As String = "", ds As New DataSet
-        Dim params = {AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 0, "@p0", ParameterDirection.Input), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 0, "@p1", ParameterDirection.Input),
-                      AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 9, "@p2", ParameterDirection.Input), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Date, New Date(1900, 1, 1), "@p3", ParameterDirection.Input),
-                      AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 0, "@p4", ParameterDirection.Input), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.VarChar, "0000000", "@p5", ParameterDirection.Input),
-                      AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 1, "@p6", ParameterDirection.Input)}
-        Assert.True(mDB.Data.ExecuteSPFill("LoadReadyToPayInvoicesByUser2", params, "I", ds, er), er)
-        Dim row = ds.Tables("I").Rows.Cast(Of DataRow)().Single(Function(r) CStr(r("InvoiceNumber")) = "GL-1002")
-        row("PaymentTypeID") = CInt(AlmeVo.Enums.PaymentTypes.Veltalix)
-        Dim records As New ArrayList From {New Common_Objects.InvoiceViewerRecord(row, Nothing)}
         Caliber.Globals.gCore.LoadStubs()
         Sta.Run(Sub()
-                    Using f As New Caliber.frmInvoicePayments(records), answering As Timer = Closer(Sub() AnswerModal())
-                        f.Show()
-                        Invoke(f, "btnMakePayments_Click", Nothing, EventArgs.Empty)
+                    Caliber.Globals.gUserSettingsPath = IO.Path.GetTempPath()
+                    Caliber.Globals.fMain = New Caliber.frmMain()
+                    Using tv As New Caliber.frmDXMainTreeView(), host As New Form(), viewer As New Caliber.frmInvoiceViewer(),
+                          answering As Timer = Closer(Sub()
+                                                          For Each f In Application.OpenForms.OfType(Of Caliber.frmInvoicePayments)().Where(Function(d) d.Visible AndAlso d.Tag Is Nothing).ToArray()
+                                                              f.Tag = "paying"
+                                                              f.BeginInvoke(New Action(AddressOf f.btnMakePayments.PerformClick))
+                                                          Next
+                                                          AnswerModal()
+                                                      End Sub)
+                        tv.uAdmin = New Caliber.ucAdmin() With {.fTV = tv}
+                        host.Controls.Add(tv.uAdmin)
+                        host.Show()
+                        GetType(Caliber.frmMain).GetProperty("mAdmin", Any).SetValue(Caliber.Globals.fMain, tv.uAdmin)
+                        tv.LoadControl()
+                        host.Controls.Add(viewer)
+                        viewer.bbcboFilters.EditValue = "Ready to Pay"
+                        viewer.bbRefresh.PerformClick()
+                        Dim gl = viewer.dgMain.AllRows.Single(Function(r) CStr(CType(r.Tag, DataRow)("InvoiceNumber")) = "GL-1002")
+                        CType(gl.Tag, DataRow)("PaymentTypeID") = CInt(AlmeVo.Enums.PaymentTypes.Veltalix) ' the invoice's payment type
+                        viewer.dgMain.AllRows.ForEach(Sub(r) viewer.dgMain.SetCellValue(r, viewer.colCheck.Index, r Is gl))
+                        viewer.bbPayInvoices.PerformClick()
                     End Using
                 End Sub)
-        Dim paid As New DataTable
-        Using cn As New OleDb.OleDbConnection(mDB.Data.ConnectionString), cmd As New OleDb.OleDbCommand("SELECT p.PaymentType, p.Printed, p.CheckNumber FROM Payments p JOIN AppliedPaymentsAP a ON a.PaymentID = p.PaymentID JOIN Invoices i ON i.InvoiceID = a.InvoiceID WHERE i.InvoiceNumber = ?", cn)
-            cmd.Parameters.Add(AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.VarChar, "GL-1002", "@n"))
-            cn.Open()
-            Call New OleDb.OleDbDataAdapter(cmd).Fill(paid)
-        End Using
+        Dim paid = mDB.Read("SELECT p.PaymentType, p.Printed, p.CheckNumber FROM Payments p JOIN AppliedPaymentsAP a ON a.PaymentID = p.PaymentID JOIN Invoices i ON i.InvoiceID = a.InvoiceID WHERE i.InvoiceNumber = ?", "GL-1002")
         Assert.Equal({"-9|False|0"}, paid.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & "|" & r(1) & "|" & r(2)).ToArray())
     End Sub
 
