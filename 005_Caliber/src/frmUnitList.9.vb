@@ -147,6 +147,7 @@ Partial Public Class frmUnitList
             'Remove event
             RemoveHandler EventFactory.Factory.ViolationSaved, AddressOf ViolationOrMaintenanceSaved
             RemoveHandler EventFactory.Factory.MaintenanceSaved, AddressOf ViolationOrMaintenanceSaved
+            RemoveHandler EventFactory.Factory.UnitDetailChanged, AddressOf fCus_UnitUpdated
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(GetType(frmUnitList).GetMethod("frmUnitList_Disposed", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(EventArgs)}, Nothing), ex)
             Throw
