@@ -34,7 +34,9 @@ Public Class Issue31ProcTests
         SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "Welcome1")
         Assert.True(mDB.Data.Login(er), er) ' the manager signed in, with the role's rights (Manage Templates)
         Assert.True(mDB.Data.ExecuteSQL("INSERT INTO Settings (SettingName, SettingValue) VALUES ('OverrideViolationBulkPrint', '1'), ('ViolationBulkPrintBatchMax', '12')", er), er)
-        Caliber.Globals.gUserSettingsPath = IO.Path.GetTempPath()
+        Caliber.Globals.gUserSettingsPath = IO.Path.Combine(IO.Path.GetTempPath(), "issue31-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
+        IO.Directory.CreateDirectory(Caliber.Globals.gUserSettingsPath)
+        AlmeVo.Globals.gUserSettingsPath = Caliber.Globals.gUserSettingsPath ' the viewer's own settings (its filters) start unsaved
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
         Caliber.Globals.gCore.LoadStubs() ' the portfolio's objects and the company, as the program loads them at its start
         Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
