@@ -30,7 +30,7 @@ Public Class Issue31ProcTests
     ' the viewer and its Bulk Print Options.
     <Fact>
     Public Sub MaintenanceBulkPrint_TakesTheBatchPrintOverrides()
-        Dim er As String = "", showBatch As Boolean = True, viewing As Boolean = False
+        Dim er As String = "", showBatch As Boolean = True
         SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "Welcome1")
         Assert.True(mDB.Data.Login(er), er) ' the manager signed in, with the role's rights (Manage Templates)
         Assert.True(mDB.Data.ExecuteSQL("INSERT INTO Settings (SettingName, SettingValue) VALUES ('OverrideViolationBulkPrint', '1'), ('ViolationBulkPrintBatchMax', '12')", er), er)
@@ -43,8 +43,7 @@ Public Class Issue31ProcTests
         Sta.Run(Sub()
                     Using closer As New Timer With {.Interval = 300, .Enabled = True}
                         AddHandler closer.Tick, Sub()
-                                                    ' The template's save closes its own status window when its worker ends; the viewer's are closed.
-                                                    If viewing Then Array.ForEach(Application.OpenForms.OfType(Of Common_Objects.frmStatus)().Where(Function(d) d.Visible).ToArray(), Sub(d) d.Close())
+                                                    ' A status window closes itself when its worker ends (the template's save, the viewer's loads).
                                                     For Each d In Application.OpenForms.OfType(Of Caliber.frmBulkPrintFilter)().ToArray()
                                                         showBatch = Field(Of Boolean)(d, "bShowPrintBatch") : d.Close()
                                                     Next
@@ -60,7 +59,6 @@ Public Class Issue31ProcTests
                             usage.SetItemChecked(Enumerable.Range(0, usage.Items.Count).Single(Function(i) CType(usage.Items(i), Common_Objects.ListItem).Text = "Work Order"), True)
                             t.btnSave.PerformClick()
                         End Using
-                        viewing = True
                         Caliber.Globals.fMain = New Caliber.frmMain()
                         Using tv As New Caliber.frmDXMainTreeView(), host As New Form(), v As New Caliber.frmDXMaintenanceViewer()
                             tv.uAdmin = New Caliber.ucAdmin() With {.fTV = tv}
