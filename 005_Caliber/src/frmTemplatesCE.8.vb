@@ -312,6 +312,9 @@ Partial Public Class frmTemplatesCE
         End If
 
         If State = ObjectStates.New Then
+            ' A template of a usage that no template had yet found no category node (the tree lists the usages that
+            ' have templates): now that it is saved, the tree is listed again with its category, and its node found there.
+            If node Is Nothing Then LoadTemplateTypes() : tvMain.ExpandAll() : node = tvMain.GetNodeList().Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().First(Function(n) Equals(n.Tag, curTemplate.TemplateID))
             ' A new node gets its Template tag only after a successful save.
             node.Tag = curTemplate
             curNode = node
