@@ -40,7 +40,6 @@ namespace Microsoft.Office.Interop.Word
         public Dialog Dialogs(WdWordDialog index) => new Dialog(this, index);
         public string Caption { get; set; } = "Word";
         public WdWindowState WindowState { get; set; }
-        public bool Visible { get; set; }
         public void Quit(object SaveChanges = null) { Documents.CloseAll(); }
     }
 
@@ -111,7 +110,7 @@ namespace Microsoft.Office.Interop.Word
                 }
             PdfText.Write(text, OutputFileName, PageSetup);
         }
-        public void Close(object SaveChanges = null, object OriginalFormat = null, object RouteDocument = null) { owner.Remove(this); }
+        public void Close(object SaveChanges = null, object OriginalFormat = null, object RouteDocument = null) { CloseWindow(SaveChanges); owner.Remove(this); }
     }
 
     public class Bookmarks : IEnumerable<Bookmark>
