@@ -23,6 +23,19 @@ Public Class DJWindowsDataGridView
         ReportNewRow()
         MyBase.OnRowEnter(e)
     End Sub
+    ' Mono ends the edit of a cell in the new row while it still is the new row (whose cells read back empty) and makes the
+    ' next new row only then: CellEndEdit is raised once that is done, when the cell reads what was typed, as on .NET (and
+    ' the cell entered meanwhile shows what its handlers put in the row).
+    Protected Overrides Sub OnCellEndEdit(e As DataGridViewCellEventArgs)
+        If e.RowIndex = NewRowIndex AndAlso IsHandleCreated Then
+            BeginInvoke(New Action(Sub()
+                                       MyBase.OnCellEndEdit(e)
+                                       If IsCurrentCellInEditMode Then RefreshEdit()
+                                   End Sub))
+        Else
+            MyBase.OnCellEndEdit(e)
+        End If
+    End Sub
     Private Sub DJWindowsDataGridView_Paint(sender As Object, e As PaintEventArgs) Handles MyClass.Paint
         Dim oSkin As DevExpress.Skins.Skin, oElement As DevExpress.Skins.SkinElement
 
