@@ -2,8 +2,9 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Issue 43, what was left of points 3 and 5: Templates > New makes the first escrow letter template and opens it in the
-' editor; the text typed into a template's document in Templates > Edit Template is stored with its field codes.
+' Issue 43, what was left of points 3, 4 and 5: Templates > New makes the first escrow letter template and opens it in the
+' editor; the text typed into a template's document in Templates > Edit Template is stored with its field codes; a client
+' chosen in the Journal Entry Batch grid's new row is taken from the second row on.
 Public Class Issue43LeftTests
     Implements IClassFixture(Of LocalDatabase)
 
@@ -95,6 +96,29 @@ Public Class Issue43LeftTests
         Dim bin As Byte() = Nothing
         Assert.True(mDB.Data.DownloadObject(bin, "Templates", "TemplateID", "DocBLOB", t.TemplateID, er), er)
         Assert.Contains("Escrow status for [OwnerName\v fc:", Text.Encoding.Default.GetString(bin))
+    End Sub
+
+    ' Enter Journal Entry Batch: a client chosen in the grid's new row after the first two (a Willow Creek HOA entry and its
+    ' balancing line) is taken, its code filled in, as the user picks it in the row's Client list and leaves the cell.
+    <Fact>
+    Public Sub JournalEntryBatch_ClientChosenInALaterNewRow_IsTaken()
+        Dim code As Object = Nothing
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmMultiJEs()
+                        f.Show()
+                        Application.DoEvents()
+                        Dim grid = Field(Of DataGridView)(f, "_dgMain")
+                        For Each client In {"Willow Creek HOA", "Willow Creek HOA", "Harbor View Rentals"}
+                            grid.CurrentCell = grid.Rows(grid.NewRowIndex).Cells(0)
+                            grid.BeginEdit(True)
+                            CType(grid.EditingControl, ComboBox).SelectedItem = client
+                            grid.EndEdit()
+                            Application.DoEvents()
+                        Next
+                        code = grid.Rows(grid.NewRowIndex - 1).Cells(1).Value
+                    End Using
+                End Sub)
+        Assert.Equal("HVR", code)
     End Sub
 
 End Class
