@@ -2598,7 +2598,9 @@ CREATE TABLE IF NOT EXISTS TemplateFieldCodes (
   ItemCount integer,
   ItemOrder integer,
   BlankText text,
-  IsDeleted boolean NOT NULL DEFAULT false
+  IsDeleted boolean NOT NULL DEFAULT false,
+  LastModified timestamp,
+  ModifiedBy integer
 );
 
 CREATE TABLE IF NOT EXISTS Templates (
