@@ -4004,17 +4004,17 @@ Public Class Enums
         rptDriveOrderList
         rptHomeownerActivityReportDetailCC
         rptNetProClicks
-        rptPELRAVELBudgetBalanceCCSumSU
-        rptPELRAVELBudgetComparison
-        rptPELRAVELBudgetVariance
-        rptPELRAVELBudgetVarianceCC
-        rptPELRAVELForecastVariance
-        rptPELRAVELForecastVarianceCC
-        rptPELRAVELMonthlyFlBud
-        rptPELRAVELOpCapBudgetVariance
-        rptPELRAVELOpCapBudgetVarianceCC
-        rptPELRAVELOpCapBudgetVarianceCCSU
-        rptRemittanceACHReasPosting
+        rptPELRAVELBudgetBalanceCCSumSU = PELRAVELBudgetDetailReport
+        rptPELRAVELBudgetComparison = rptNetProClicks + 2
+        rptPELRAVELBudgetVariance = PELRAVELBudgetComparison
+        rptPELRAVELBudgetVarianceCC = PELRAVELBudgetComparisonByCC
+        rptPELRAVELForecastVariance = PELRAVELBudgetProjectionReport
+        rptPELRAVELForecastVarianceCC = PELRAVELBudgetProjectionReportByCC
+        rptPELRAVELMonthlyFlBud = PELRAVELCashFlowReport
+        rptPELRAVELOpCapBudgetVariance = PELRAVELBudgetSummaryReport
+        rptPELRAVELOpCapBudgetVarianceCC = PELRAVELBudgetDetailReportByCC
+        rptPELRAVELOpCapBudgetVarianceCCSU = PELRAVELCashFlowReportByCC
+        rptRemittanceACHReasPosting = rptNetProClicks + 11
         rtRentRollDetailReport
         sbTitle
         ucFullCheckRegisterSingleAccount
