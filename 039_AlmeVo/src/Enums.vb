@@ -4849,7 +4849,7 @@ Public Class Enums
         Standard = 26
         ' Names the 005 (Caliber) files use.
         Payable = 27
-        SentToiColligo = 28
+        SentToiColligo = iColligoImport
         System = 29
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         Caliber = 30
