@@ -1743,7 +1743,7 @@ Public Class Enums
         ChargeFee = 19
         EmailStatement = 20
         FeeCharged = Fined
-        Letter = 22
+        Letter = PrintedLetter
         LetterMassGenerated = 23
         LetterNeedsPrinting = ReadyToSendLetter
         LetterPrinted = PrintedLetter
@@ -1762,8 +1762,8 @@ Public Class Enums
         EmailedStatement = StatementEmailed
         FeeAssessed = FeeCharged
         Late_Notice = 36
-        LetterCreated = 37
-        LetterResent = 38
+        LetterCreated = PrintedLetter
+        LetterResent = ReprintedLetter
         Manual_stage = 39
         MonetaryCharge = 40
         Notification = 41
@@ -1771,7 +1771,7 @@ Public Class Enums
         Print = 43
         PrintAccountStatement = 44
         PrintDocument = 45
-        PrintLetter = 46
+        PrintLetter = PrintedLetter
         PrintedDocument = 47
         PrintedStatement = StatementPrinted
         Process = 48
