@@ -3798,8 +3798,8 @@ Public Class Enums
         ACHPendingPaymentReport
         ACHRegister
         APAgingReport
-        APDistribution
-        APNewInvoiceLogReport
+        APDistribution = APDistributionToGLReport
+        APNewInvoiceLogReport = 1007
         APPayeeStatementDetail
         APUniqueID2
         AP_DISTRIBUTION_RECLASS_INVOICE
@@ -3807,8 +3807,8 @@ Public Class Enums
         ARAgingByLastName
         ARAgingByLotNumber
         ARAgingByName
-        ARAgingDetailReport
-        ARAgingDetailbyLotNumber
+        ARAgingDetailReport = ARAgingDetail
+        ARAgingDetailbyLotNumber = 1016
         ARAgingDetailbyLotNumberTransAcct
         ARAgingDetailbyStreetName
         ARAgingReportByPC
@@ -3828,10 +3828,10 @@ Public Class Enums
         AgingByPostingCodeSingleCostCenter
         AgingByStreet
         AgingReportPostingCodeSelection
-        AllJEReport
-        AmountReceivable
-        AnnualBudget
-        ApUniqueID
+        AllJEReport = GLAllJEEntriesReport
+        AmountReceivable = 1037
+        AnnualBudget = AnnualBudgetReport
+        ApUniqueID = 1039
         Architectural
         ArchitecturalReportGroup
         BREXceptionsReport
@@ -3850,11 +3850,11 @@ Public Class Enums
         BudgetComparisonByPCCC
         BudgetComparisonByPostingCode
         BudgetComparisonCondensedFormat
-        BudgetComparisonTwelveMonths
-        BudgetComparisonvsActual
+        BudgetComparisonTwelveMonths = BudgetComparison12Months
+        BudgetComparisonvsActual = 1059
         BudgetDetail
-        BudgetEvaluation
-        Budget_Comparison_vs_Actual
+        BudgetEvaluation = BudgetEvaluationReport
+        Budget_Comparison_vs_Actual = 1062
         Budget_Comparison_vs_Actual_CostCenter
         BusinessUnitCashApplication
         ByCostCenterBudgetComparisonCondensedFormat
@@ -3865,8 +3865,8 @@ Public Class Enums
         CashFlow
         CashFlowByCostCenter
         CashFlowEnhanced
-        CashFlowStatementbyMonth
-        CheckRegOneAccountWithBalancing
+        CashFlowStatementbyMonth = CashFlowReportByPeriod
+        CheckRegOneAccountWithBalancing = 1074
         CheckRegisterByAccount
         CheckRegisterSingleTransactionCategory
         CheckRegistersByDate
@@ -3895,9 +3895,9 @@ Public Class Enums
         GLCC
         GLCCT
         GLMonthEndByAcctRefined
-        GLReport
-        GLReportByCC
-        GLTCC
+        GLReport = GeneralLedgerOrig
+        GLReportByCC = GeneralLedgerBYCCReport
+        GLTCC = 1105
         GLTransactionDetailbyPostingDate
         GLTransactionDetailbyPostingDateMonth
         GLTransactionDetailbyPostingDateMonthR
@@ -3921,8 +3921,8 @@ Public Class Enums
         Homeowner_Contact
         INTERESTREPORT
         ImplementationDocuments
-        IncomeStatement
-        IncomeStatementByCostCenter
+        IncomeStatement = IncomeStatementCC
+        IncomeStatementByCostCenter = 1130
         IncomeStatementComp
         IncomeStatementSingleCostCenFin
         IncomeStatementSingleCostCenter
@@ -3937,8 +3937,8 @@ Public Class Enums
         LettersBulk
         LockboxReportingCodes
         MUTUALPAYBANKACCOUNTSREPORT
-        MailingMatrix
-        Maintenance
+        MailingMatrix = MailingMatrixReport
+        Maintenance = 1146
         MaintenanceReportGroup
         MassAdvance
         MelretroCustomBalanceSheet
@@ -3949,18 +3949,18 @@ Public Class Enums
         OwnerNames
         OwnerTenantRoster
         PENDINGOUTGOINGACHPAYMENTREPORT
-        PREPAID
-        Parking
-        PassBadgeKey
-        PayPlansDetail
+        PREPAID = PrepaidReport
+        Parking = 1158
+        PassBadgeKey = PassBadgeKeyReport
+        PayPlansDetail = 1160
         PayPlansSummary
         PayPlansSummary_by_PlanName
         PaymentRegister
         PendingOneTimeACH
         Pets
         PrepaidBalance
-        PrepaidByTAcct
-        PrepaidCCReport
+        PrepaidByTAcct = PrepaidReportbyTAcct
+        PrepaidCCReport = 1168
         PrepaidLedger
         Program_Errors
         PropertyChecklist
@@ -3968,8 +3968,8 @@ Public Class Enums
         PyramidCustomReportRentRollDetailReport
         Reconcilation
         ReconciliaitionReportOutstandingOnly
-        RentRoll
-        RentRollByPC
+        RentRoll = RentRollReport
+        RentRollByPC = 1177
         RentRollByPCCC
         RentRollByPCCCDetailed
         RentRollByPCDetailed
