@@ -3903,8 +3903,8 @@ Public Class Enums
         GLTransactionDetailbyPostingDateMonthR
         GLTransactionsByAccount
         GLTransactionsByCostCenter
-        GLTrialBalanceCC
-        GeneralLedger
+        GLTrialBalanceCC = GLTrailBalanceCC
+        GeneralLedger = 1112
         GeneralLedgerReportRG
         GeneralLedgerReportU
         GeneralLedgerSumByFundAndTAcct
@@ -3985,8 +3985,8 @@ Public Class Enums
         TransBillingListing
         Unit
         UnitNoTransaction
-        UnitPhoto
-        VacantClosingReport
+        UnitPhoto = UnitPhotoReport
+        VacantClosingReport = 1194
         VehicleRosterReport
         Vendor1099AllDetailsHomeReport
         Vendor1099Listing
@@ -4098,7 +4098,7 @@ Public Class Enums
         PrepaidAndAR = PrepaidAndARDual
         PritevoCustomMonthlyRentRoll = 528
         ReconReport = 529
-        RentRollCC = 530
+        RentRollCC = RentRollReportCC
         RepairLog = 531
         SecurityDeposit = SecurityDeposits
         SendLetterReport = 533
