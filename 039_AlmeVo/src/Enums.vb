@@ -1743,7 +1743,7 @@ Public Class Enums
         ChargeFee = 19
         EmailStatement = 20
         FeeCharged = Fined
-        Letter = 22
+        Letter = PrintedLetter
         LetterMassGenerated = 23
         LetterNeedsPrinting = ReadyToSendLetter
         LetterPrinted = PrintedLetter
@@ -1762,8 +1762,8 @@ Public Class Enums
         EmailedStatement = StatementEmailed
         FeeAssessed = FeeCharged
         Late_Notice = 36
-        LetterCreated = 37
-        LetterResent = 38
+        LetterCreated = PrintedLetter
+        LetterResent = ReprintedLetter
         Manual_stage = 39
         MonetaryCharge = 40
         Notification = 41
@@ -1771,7 +1771,7 @@ Public Class Enums
         Print = 43
         PrintAccountStatement = 44
         PrintDocument = 45
-        PrintLetter = 46
+        PrintLetter = PrintedLetter
         PrintedDocument = 47
         PrintedStatement = StatementPrinted
         Process = 48
@@ -3800,8 +3800,8 @@ Public Class Enums
         ACHPendingPaymentReport
         ACHRegister
         APAgingReport
-        APDistribution
-        APNewInvoiceLogReport
+        APDistribution = APDistributionToGLReport
+        APNewInvoiceLogReport = 1007
         APPayeeStatementDetail
         APUniqueID2
         AP_DISTRIBUTION_RECLASS_INVOICE
@@ -3809,8 +3809,8 @@ Public Class Enums
         ARAgingByLastName
         ARAgingByLotNumber
         ARAgingByName
-        ARAgingDetailReport
-        ARAgingDetailbyLotNumber
+        ARAgingDetailReport = ARAgingDetail
+        ARAgingDetailbyLotNumber = 1016
         ARAgingDetailbyLotNumberTransAcct
         ARAgingDetailbyStreetName
         ARAgingReportByPC
@@ -3830,10 +3830,10 @@ Public Class Enums
         AgingByPostingCodeSingleCostCenter
         AgingByStreet
         AgingReportPostingCodeSelection
-        AllJEReport
-        AmountReceivable
-        AnnualBudget
-        ApUniqueID
+        AllJEReport = GLAllJEEntriesReport
+        AmountReceivable = 1037
+        AnnualBudget = AnnualBudgetReport
+        ApUniqueID = 1039
         Architectural
         ArchitecturalReportGroup
         BREXceptionsReport
@@ -3852,11 +3852,11 @@ Public Class Enums
         BudgetComparisonByPCCC
         BudgetComparisonByPostingCode
         BudgetComparisonCondensedFormat
-        BudgetComparisonTwelveMonths
-        BudgetComparisonvsActual
+        BudgetComparisonTwelveMonths = BudgetComparison12Months
+        BudgetComparisonvsActual = 1059
         BudgetDetail
-        BudgetEvaluation
-        Budget_Comparison_vs_Actual
+        BudgetEvaluation = BudgetEvaluationReport
+        Budget_Comparison_vs_Actual = 1062
         Budget_Comparison_vs_Actual_CostCenter
         BusinessUnitCashApplication
         ByCostCenterBudgetComparisonCondensedFormat
@@ -3867,8 +3867,8 @@ Public Class Enums
         CashFlow
         CashFlowByCostCenter
         CashFlowEnhanced
-        CashFlowStatementbyMonth
-        CheckRegOneAccountWithBalancing
+        CashFlowStatementbyMonth = CashFlowReportByPeriod
+        CheckRegOneAccountWithBalancing = 1074
         CheckRegisterByAccount
         CheckRegisterSingleTransactionCategory
         CheckRegistersByDate
@@ -3897,16 +3897,16 @@ Public Class Enums
         GLCC
         GLCCT
         GLMonthEndByAcctRefined
-        GLReport
-        GLReportByCC
-        GLTCC
+        GLReport = GeneralLedgerOrig
+        GLReportByCC = GeneralLedgerBYCCReport
+        GLTCC = 1105
         GLTransactionDetailbyPostingDate
         GLTransactionDetailbyPostingDateMonth
         GLTransactionDetailbyPostingDateMonthR
         GLTransactionsByAccount
         GLTransactionsByCostCenter
-        GLTrialBalanceCC
-        GeneralLedger
+        GLTrialBalanceCC = GLTrailBalanceCC
+        GeneralLedger = 1112
         GeneralLedgerReportRG
         GeneralLedgerReportU
         GeneralLedgerSumByFundAndTAcct
@@ -3923,8 +3923,8 @@ Public Class Enums
         Homeowner_Contact
         INTERESTREPORT
         ImplementationDocuments
-        IncomeStatement
-        IncomeStatementByCostCenter
+        IncomeStatement = IncomeStatementCC
+        IncomeStatementByCostCenter = 1130
         IncomeStatementComp
         IncomeStatementSingleCostCenFin
         IncomeStatementSingleCostCenter
@@ -3939,8 +3939,8 @@ Public Class Enums
         LettersBulk
         LockboxReportingCodes
         MUTUALPAYBANKACCOUNTSREPORT
-        MailingMatrix
-        Maintenance
+        MailingMatrix = MailingMatrixReport
+        Maintenance = 1146
         MaintenanceReportGroup
         MassAdvance
         MelretroCustomBalanceSheet
@@ -3951,18 +3951,18 @@ Public Class Enums
         OwnerNames
         OwnerTenantRoster
         PENDINGOUTGOINGACHPAYMENTREPORT
-        PREPAID
-        Parking
-        PassBadgeKey
-        PayPlansDetail
+        PREPAID = PrepaidReport
+        Parking = 1158
+        PassBadgeKey = PassBadgeKeyReport
+        PayPlansDetail = 1160
         PayPlansSummary
         PayPlansSummary_by_PlanName
         PaymentRegister
         PendingOneTimeACH
         Pets
         PrepaidBalance
-        PrepaidByTAcct
-        PrepaidCCReport
+        PrepaidByTAcct = PrepaidReportbyTAcct
+        PrepaidCCReport = 1168
         PrepaidLedger
         Program_Errors
         PropertyChecklist
@@ -3970,8 +3970,8 @@ Public Class Enums
         PyramidCustomReportRentRollDetailReport
         Reconcilation
         ReconciliaitionReportOutstandingOnly
-        RentRoll
-        RentRollByPC
+        RentRoll = RentRollReport
+        RentRollByPC = 1177
         RentRollByPCCC
         RentRollByPCCCDetailed
         RentRollByPCDetailed
@@ -3987,8 +3987,8 @@ Public Class Enums
         TransBillingListing
         Unit
         UnitNoTransaction
-        UnitPhoto
-        VacantClosingReport
+        UnitPhoto = UnitPhotoReport
+        VacantClosingReport = 1194
         VehicleRosterReport
         Vendor1099AllDetailsHomeReport
         Vendor1099Listing
@@ -4006,17 +4006,17 @@ Public Class Enums
         rptDriveOrderList
         rptHomeownerActivityReportDetailCC
         rptNetProClicks
-        rptPELRAVELBudgetBalanceCCSumSU
-        rptPELRAVELBudgetComparison
-        rptPELRAVELBudgetVariance
-        rptPELRAVELBudgetVarianceCC
-        rptPELRAVELForecastVariance
-        rptPELRAVELForecastVarianceCC
-        rptPELRAVELMonthlyFlBud
-        rptPELRAVELOpCapBudgetVariance
-        rptPELRAVELOpCapBudgetVarianceCC
-        rptPELRAVELOpCapBudgetVarianceCCSU
-        rptRemittanceACHReasPosting
+        rptPELRAVELBudgetBalanceCCSumSU = PELRAVELBudgetDetailReport
+        rptPELRAVELBudgetComparison = rptNetProClicks + 2
+        rptPELRAVELBudgetVariance = PELRAVELBudgetComparison
+        rptPELRAVELBudgetVarianceCC = PELRAVELBudgetComparisonByCC
+        rptPELRAVELForecastVariance = PELRAVELBudgetProjectionReport
+        rptPELRAVELForecastVarianceCC = PELRAVELBudgetProjectionReportByCC
+        rptPELRAVELMonthlyFlBud = PELRAVELCashFlowReport
+        rptPELRAVELOpCapBudgetVariance = PELRAVELBudgetSummaryReport
+        rptPELRAVELOpCapBudgetVarianceCC = PELRAVELBudgetDetailReportByCC
+        rptPELRAVELOpCapBudgetVarianceCCSU = PELRAVELCashFlowReportByCC
+        rptRemittanceACHReasPosting = rptNetProClicks + 11
         rtRentRollDetailReport
         sbTitle
         ucFullCheckRegisterSingleAccount
@@ -4032,29 +4032,29 @@ Public Class Enums
         ' Report kinds the 005 (Caliber) report toolboxes and viewers run (numbered on from the last).
         ACHBatchRun = 448
         ACHDataReport = 449
-        APDistributionReclass = 450
-        ARAgingReport = 451
-        ARAgingReportByPCS = 452
-        ARAgingReportByPCSSingleCC = 453
-        ARAgingReportDetailTAcct = 454
-        ARAgingReportDetailTAcctSingleCC = 455
-        ARAgingReportDetailbyPC = 456
-        ARAgingReportSingleCC = 457
-        ARTransaction = 458
-        AchAndCynoViaScheduledPayment = 459
+        APDistributionReclass = APDistributionToGLReclassReport
+        ARAgingReport = ARAging
+        ARAgingReportByPCS = ARAgingSummaryByPostingCode
+        ARAgingReportByPCSSingleCC = ARAgingSummaryByPostingCodeAndSingleCC
+        ARAgingReportDetailTAcct = ARAgingDetailByTAcct
+        ARAgingReportDetailTAcctSingleCC = ARAgingDetailByTAcctAndSingleCC
+        ARAgingReportDetailbyPC = ArAgingDetailByPC
+        ARAgingReportSingleCC = ARAgingBySingleCC
+        ARTransaction = ARTransactionBasedReport
+        AchAndCynoViaScheduledPayment = AchCynoViaSchedulepaymentReport
         ActiveClientUnitCount = 460
         AllHomeowners = 461
-        ApBankAccounts = 462
-        ApVendors = 463
+        ApBankAccounts = ApBankAccountReport
+        ApVendors = ApVendorReport
         ArAgingReportDetailReport = 465
-        ArAgingReportDetailReportSingleCC = 466
-        AssessmentIncome = 467
+        ArAgingReportDetailReportSingleCC = ARAgingDetailBySingleCC
+        AssessmentIncome = CashReceivedReport
         BankReconciliations = 468
         BankReconciliationsAllPages = 469
         BasicHTML = 470
         BatchReport = 471
-        BoardPacket = 473
-        BudgetPlanning = 474
+        BoardPacket = BoardPacketReport
+        BudgetPlanning = BudgetPlanningReport
         CA_DelinquencyReport = 475
         CA_InvoiceReport = 476
         CA_LettersReport = 477
@@ -4063,18 +4063,18 @@ Public Class Enums
         CDDailyLog = 480
         CSViolation = 481
         CaliberWebMailing = 482
-        CaliberWebUsage = 483
+        CaliberWebUsage = CaliberWebUsageReport
         CaliberWebUserName = 484
-        CashApplication = 485
+        CashApplication = CashApplicationReport
         CashBalances = 486
         CashReceived = 488
-        CheckRegisterSingleAccount = 489
+        CheckRegisterSingleAccount = FullCheckRegisterSingleAccount
         ClientClosing = 490
         ClientLockbox = 491
-        ContactReport = 492
-        CorporateAccountARAging = 493
+        ContactReport = ContactBasedReport
+        CorporateAccountARAging = CorporateAccountingARAgingReport
         EmailDropReport = 494
-        EmergencyContact = 495
+        EmergencyContact = EmergencyContactReport
         FieldCodeList = 496
         GLReportRefined = 497
         GLReportRefinedByCC = 498
@@ -4084,25 +4084,25 @@ Public Class Enums
         HomeBankInfo = 502
         HomeLevelAccountActivity = 503
         HomeLevelAccountBalance = 504
-        HomeownerActivityTAcct = 505
-        HomeownerActivityTAcctBasicCC = 506
-        HomeownerActivityTAcctDetail = 507
-        HomeownerActivityTAcctDetailCC = 508
-        HomeownerResale = 509
-        IncomeStatementSingleCC = 510
+        HomeownerActivityTAcct = HomeownerActivityReportBasic
+        HomeownerActivityTAcctBasicCC = HomeownerActivityReportBasicCC
+        HomeownerActivityTAcctDetail = HomeownerActivityReportDetailed
+        HomeownerActivityTAcctDetailCC = HomeownerActivityReportDetailedCC
+        HomeownerResale = HomeownerResaleReport
+        IncomeStatementSingleCC = IncomeStatementComparisonByCC
         InsuranceReport = 511
-        KeysCustomReport = 513
-        KnowledgeBase = 514
+        KeysCustomReport = KeysCustomViolationReport
+        KnowledgeBase = KnowledgeBaseDetailed
         MaintenanceCompanyInvoices = 515
-        MelretroCustomBalanceSheetReport = 516
+        MelretroCustomBalanceSheetReport = MelretroManagementBalanceSheet
         OISummary = 517
         OpenChargesByPC = 518
-        PrepaidAndAR = 527
+        PrepaidAndAR = PrepaidAndARDual
         PritevoCustomMonthlyRentRoll = 528
         ReconReport = 529
-        RentRollCC = 530
+        RentRollCC = RentRollReportCC
         RepairLog = 531
-        SecurityDeposit = 532
+        SecurityDeposit = SecurityDeposits
         SendLetterReport = 533
         UserCustom = 534
         UserDisplay = 535
@@ -4851,7 +4851,7 @@ Public Class Enums
         Standard = 26
         ' Names the 005 (Caliber) files use.
         Payable = 27
-        SentToiColligo = 28
+        SentToiColligo = iColligoImport
         System = 29
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         Caliber = 30
