@@ -643,14 +643,14 @@ RETURNS TABLE (ClientID integer, ClientName varchar, ClientLegalName varchar, Cl
   MailingAddress2 varchar, MailingCity varchar, MailingState varchar, MailingZip varchar, TotalAmountDue numeric, ClosingDate timestamp,
   LocX integer, LocY integer, RegAssmtName text, RegAssmtAmount text, RegAssmtFreq text, ViolationDate text, ViolationNumber text,
   ViolationCategory text, ViolationItem text, InsCompanyName text, InsContact text, InsContactPhone text, InsType text,
-  WCBalance numeric, WCRequired numeric, WCDiff numeric, CurrentDate date)
+  WCBalance numeric, WCRequired numeric, WCDiff numeric, CurrentDate date, UnitAddress varchar)
 LANGUAGE sql STABLE AS $$
   SELECT p.ClientID, p.ClientName, p.ClientLegalName, p.ClientCode, p.ManagerName, p.ManagerEmail, p.MgmtCoName, p.UnitAccountID, p.AccountNumber,
     p.UnitID, p.LotNumber, p.UnitNumber, p.UnitAddress1, p.UnitAddress2, p.UnitCity, p.UnitState, p.UnitZip, p.ParcelNumber, p.OwnerName,
     p.MailingAddress1, p.MailingAddress2, p.MailingCity, p.MailingState, p.MailingZip, p.TotalAmountDue, $2, NULL::integer, NULL::integer,
     ra.Names, ra.Amounts, ra.Freqs, vi.Dates, vi.Numbers, vi.Cats, vi.Items, ins.Companies, ins.Contacts, ins.Phones, ins.Types,
     COALESCE(u.WorkingCapitalBalance, 0)::numeric, COALESCE(u.RequiredWorkingCapital, 0)::numeric,
-    (COALESCE(u.RequiredWorkingCapital, 0) - COALESCE(u.WorkingCapitalBalance, 0))::numeric, CURRENT_DATE
+    (COALESCE(u.RequiredWorkingCapital, 0) - COALESCE(u.WorkingCapitalBalance, 0))::numeric, CURRENT_DATE, p.UnitAddress1
   FROM rprt_account_print_info($1, $2 + interval '1 day', NULL) p
   LEFT JOIN Units u ON u.UnitID = p.UnitID
   LEFT JOIN LATERAL (SELECT string_agg(COALESCE(b.Name, b.Description, ''), '|' ORDER BY b.BillingRecordID) AS Names,
