@@ -245,18 +245,20 @@ LANGUAGE sql AS $$
 $$;
 
 -- 089 SecurityDepositReport: each homeowner account's security deposit balance (security-deposit
--- transaction accounts) as of a date.
+-- transaction accounts) as of a date, by the cost center it was posted to.
 CREATE OR REPLACE FUNCTION REPORT_SecurityDeposits(p_clientid integer, p_asofdate timestamp)
-RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, DisplayName varchar, Address1 varchar, IsCurrent boolean, IsPrimary boolean, SecDepBalance numeric(19,4))
+RETURNS TABLE (UnitAccountID integer, AccountNumber varchar, DisplayName varchar, Address1 varchar, IsCurrent boolean, IsPrimary boolean, SecDepBalance numeric(19,4),
+  CostCenterName varchar)
 LANGUAGE sql AS $$
   SELECT ua.UnitAccountID, ua.AccountNumber,
          (SELECT ct.FirstName || ' ' || ct.LastName FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID
           WHERE l.UnitAccountID = ua.UnitAccountID ORDER BY ct.ContactID LIMIT 1),
-         u.Address1, NOT ua.IsDeleted, true, sum(t.Amount)
+         u.Address1, NOT ua.IsDeleted, true, sum(t.Amount), cc.CostCenterName
   FROM ARTransactions t JOIN TransactionAccounts ta ON ta.TAcctID = t.TAcctID AND COALESCE(ta.SecDeposit, false)
   JOIN UnitAccounts ua ON ua.UnitAccountID = t.UnitAccountID LEFT JOIN Units u ON u.UnitID = ua.UnitID
+  LEFT JOIN CostCenters cc ON cc.CostCenterID = t.CostCenterID
   WHERE t.ClientID = p_clientid AND t.PostingDate <= p_asofdate AND NOT COALESCE(t.IsDeleted, false)
-  GROUP BY ua.UnitAccountID, ua.AccountNumber, u.Address1, ua.IsDeleted
+  GROUP BY ua.UnitAccountID, ua.AccountNumber, u.Address1, ua.IsDeleted, cc.CostCenterName
   HAVING sum(t.Amount) <> 0
   ORDER BY ua.AccountNumber;
 $$;
