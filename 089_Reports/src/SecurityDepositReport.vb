@@ -45,7 +45,7 @@ Public Class SecurityDepositReport
 			' header is midnight of the chosen day.
 			mASOfDate = New Date(mASOfDate.Year, mASOfDate.Month, mASOfDate.Day, 0, 0, 0)
 
-			sSQL = "EXEC [REPORT_SecurityDeposits] " & iNull(ClientID) & ", " & dNull(mASOfDate)
+			sSQL = "EXEC [REPORT_SecurityDeposits] " & iNull(ClientID) & ", " & dNull(mASOfDate, 1)
 
 			If Not DT.SelectFillDataset(sSQL, "data", mDS, erMsg) Then
 				Return False

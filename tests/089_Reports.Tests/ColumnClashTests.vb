@@ -44,4 +44,17 @@ Public Class ColumnClashTests
         Assert.Contains("$150.00", report.mHTML)
         Assert.Contains("$100.00", report.mHTML)
     End Sub
+
+    ' Security Deposits (the client's report list): with the assessments account made a security deposit account, as Master
+    ' Transaction Accounts saves it, each home's balance on it through the as-of date, by cost center (the report passed its date
+    ' unquoted, which divides as numbers, and read CostCenterName, which the procedure lacked).
+    <Fact>
+    Public Sub SecurityDeposits_ListEachHomesBalance()
+        Assert.True(New Common_Objects.TransactionAccount() With {.TAcctID = 1, .TAcctName = "Assessments", .Description = "Regular assessments",
+                                                                 .IsDefault = True, .SecurityDepositAccount = True}.Save())
+        Dim report As New Reports.SecurityDepositReport(mCP, 1, "Security Deposits", "Willow Creek HOA", #3/31/2026#)
+        Dim er As String = ""
+        Assert.True(report.RunReport(er), er)
+        Assert.Matches("(?s)Ana Silva.*50\.00.*Tom Baker.*175\.00", report.mHTML)
+    End Sub
 End Class
