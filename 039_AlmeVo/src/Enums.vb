@@ -842,7 +842,7 @@ Public Class Enums
         NoteAdded = 44
         PMAPrint = 45
         PrintCustomTemplate = 46
-        PrintStandardTemplate = 47
+        PrintStandardTemplate = PrintedTemplate
         PrintedLetter = PrintedTemplate
         ReadyToEmailDocument = 49
         ReadyToEmailTemplate = 50
@@ -851,11 +851,11 @@ Public Class Enums
         ScheduleTask = 53
         SetTaskDueDate = 54
         Set_Attached_Document = 55
-        Set_Building_Approval = 56
+        Set_Building_Approval = BoardApproval
         UpdateInformation = 57
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
-        Email = 58
-        Print = 59
+        Email = EmailedLetter
+        Print = PrintedLetter
     End Enum
 
     Public Enum ArchitecturalActions
