@@ -1345,27 +1345,27 @@ Public Class Enums
         ' The printing files (074) name the large coupon so.
         BIG = Large
         ' Names the BelteLin (070) files use.
-        Jumbo = 4
-        Landscape = 5
-        Normal = 6
+        Jumbo = Large
+        Landscape = SmallWithStub
+        Normal = Small
         xFourAcross = 7
         xThreeAcross = 8
         xTwoAcross = 9
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
-        FiveSeven = 10
-        FourByTwelve = 11
-        FourSeven = 12
-        FullSheet = 13
-        Medium = 14
-        Side = 15
-        Standard = 16
-        ThreeByNine = 17
-        ThreeByTwelve = 18
-        ThreeSeven = 19
+        FiveSeven = SmallWithStub
+        FourByTwelve = Large
+        FourSeven = Small
+        FullSheet = Large
+        Medium = SmallWithStub
+        Side = SmallWithStub
+        Standard = Small
+        ThreeByNine = Small
+        ThreeByTwelve = SmallWithStub
+        ThreeSeven = Large
         ' Names the 005 (Caliber) files use.
-        CouponBookHalf = 20
+        CouponBookHalf = SmallWithStub
         LargeWithStub = 21
-        Letter = 22
+        Letter = Large
         ' Names the 005 (Caliber) files use: the coupon layout form's sizes 8.5 x 3.67, 8.5 x 2.75 (with stub) and 6.0625 x 2.75.
         A4 = Large
         LargeCoupon = Large
