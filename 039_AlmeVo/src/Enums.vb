@@ -1886,7 +1886,7 @@ Public Class Enums
         Open = 0
         Closed = 1
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
-        Inactive = 2
+        Inactive = Closed
     End Enum
 
     Public Enum DeliveryMethods
