@@ -2498,7 +2498,7 @@ Public Class Enums
         ServiceRequest = 3
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         Ahead = 4
-        Completed = 5
+        Completed = Closed
         Manual = 6
         ' Names the 005 (Caliber) files use.
         Cancelled = 7
