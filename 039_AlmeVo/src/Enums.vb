@@ -3324,7 +3324,7 @@ Public Class Enums
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
         ComplianceMode = Compliance
         MaintenanceMode = Maintenance
-        Normal = 8
+        Normal = Maintenance
         Obligation = 9
         UnitListOnly = 10
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
@@ -3340,14 +3340,14 @@ Public Class Enums
         Inspector = 18
         Locations = 19
         MaintenanceItems = Maintenance
-        MaintenanceMapping = 20
+        MaintenanceMapping = Maintenance
         [Private] = 21
         Process = 22
         Properties = 23
         [Public] = 24
         Thunderbird = 25
         Violation = Compliance
-        ViolationMapping = 26
+        ViolationMapping = Compliance
         Violations = Compliance
         pmModeArchitectural = Architectural
         pmModeCollections = Delinquency
