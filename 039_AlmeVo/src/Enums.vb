@@ -4791,7 +4791,7 @@ Public Class Enums
         Scheduled = 21
         Unpaid = 22
         ' Names the 005 (Caliber) files use.
-        NoColor = 23
+        NoColor = None
         OrangeOnly = 24
         PurpleOnly = 25
         RedOnly = 26
