@@ -4772,30 +4772,30 @@ Public Class Enums
         PastDue
         All
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
-        AllViolations = 6
-        CheckViolations = 7
-        Commitments = 8
-        ComplianceViolations = 9
-        FixViolations = 10
-        ShowAllUnits = 11
+        AllViolations = None
+        CheckViolations = Monitored
+        Commitments = PastDue
+        ComplianceViolations = ServiceRequest
+        FixViolations = Open
+        ShowAllUnits = All
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
-        Aggregate = 12
+        Aggregate = All
         Closed = 13
-        Compliance = 14
-        Delinquent = 15
-        Expired = 16
-        Expiring = 17
-        Hidden = 18
-        Off = 19
-        Pending = 20
+        Compliance = Open
+        Delinquent = Monitored
+        Expired = PastDue
+        Expiring = Open
+        Hidden = None
+        Off = None
+        Pending = ServiceRequest
         Scheduled = 21
-        Unpaid = 22
+        Unpaid = Monitored
         ' Names the 005 (Caliber) files use.
         NoColor = None
-        OrangeOnly = 24
-        PurpleOnly = 25
-        RedOnly = 26
-        YellowOnly = 27
+        OrangeOnly = Monitored
+        PurpleOnly = ServiceRequest
+        RedOnly = PastDue
+        YellowOnly = Open
     End Enum
 
 
