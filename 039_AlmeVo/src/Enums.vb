@@ -187,7 +187,7 @@ Public Class Enums
         RequestCompleted = Completed
         RequestRejected = Rejected
         ' Names the 005 (Caliber) files use.
-        New_Request = 4
+        New_Request = Open
     End Enum
 
     Public Enum AccountingRequestTypes
