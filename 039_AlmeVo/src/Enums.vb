@@ -3306,8 +3306,8 @@ Public Class Enums
         Tiered
         SingleStep
         ' Names the 005 (Caliber) files use.
-        AnyDateClosing = 2
-        MonthEndClosing = 3
+        AnyDateClosing = Tiered
+        MonthEndClosing = SingleStep
     End Enum
 
 
