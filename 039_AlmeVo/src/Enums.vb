@@ -187,7 +187,7 @@ Public Class Enums
         RequestCompleted = Completed
         RequestRejected = Rejected
         ' Names the 005 (Caliber) files use.
-        New_Request = 4
+        New_Request = Open
     End Enum
 
     Public Enum AccountingRequestTypes
@@ -842,7 +842,7 @@ Public Class Enums
         NoteAdded = 44
         PMAPrint = 45
         PrintCustomTemplate = 46
-        PrintStandardTemplate = 47
+        PrintStandardTemplate = PrintedTemplate
         PrintedLetter = PrintedTemplate
         ReadyToEmailDocument = 49
         ReadyToEmailTemplate = 50
@@ -851,11 +851,11 @@ Public Class Enums
         ScheduleTask = 53
         SetTaskDueDate = 54
         Set_Attached_Document = 55
-        Set_Building_Approval = 56
+        Set_Building_Approval = BoardApproval
         UpdateInformation = 57
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
-        Email = 58
-        Print = 59
+        Email = EmailedLetter
+        Print = PrintedLetter
     End Enum
 
     Public Enum ArchitecturalActions
@@ -1345,27 +1345,27 @@ Public Class Enums
         ' The printing files (074) name the large coupon so.
         BIG = Large
         ' Names the BelteLin (070) files use.
-        Jumbo = 4
-        Landscape = 5
-        Normal = 6
+        Jumbo = Large
+        Landscape = SmallWithStub
+        Normal = Small
         xFourAcross = 7
         xThreeAcross = 8
         xTwoAcross = 9
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
-        FiveSeven = 10
-        FourByTwelve = 11
-        FourSeven = 12
-        FullSheet = 13
-        Medium = 14
-        Side = 15
-        Standard = 16
-        ThreeByNine = 17
-        ThreeByTwelve = 18
-        ThreeSeven = 19
+        FiveSeven = SmallWithStub
+        FourByTwelve = Large
+        FourSeven = Small
+        FullSheet = Large
+        Medium = SmallWithStub
+        Side = SmallWithStub
+        Standard = Small
+        ThreeByNine = Small
+        ThreeByTwelve = SmallWithStub
+        ThreeSeven = Large
         ' Names the 005 (Caliber) files use.
-        CouponBookHalf = 20
+        CouponBookHalf = SmallWithStub
         LargeWithStub = 21
-        Letter = 22
+        Letter = Large
         ' Names the 005 (Caliber) files use: the coupon layout form's sizes 8.5 x 3.67, 8.5 x 2.75 (with stub) and 6.0625 x 2.75.
         A4 = Large
         LargeCoupon = Large
@@ -1886,7 +1886,7 @@ Public Class Enums
         Open = 0
         Closed = 1
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
-        Inactive = 2
+        Inactive = Closed
     End Enum
 
     Public Enum DeliveryMethods
@@ -2498,7 +2498,7 @@ Public Class Enums
         ServiceRequest = 3
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         Ahead = 4
-        Completed = 5
+        Completed = Closed
         Manual = 6
         ' Names the 005 (Caliber) files use.
         Cancelled = 7
@@ -3306,8 +3306,8 @@ Public Class Enums
         Tiered
         SingleStep
         ' Names the 005 (Caliber) files use.
-        AnyDateClosing = 2
-        MonthEndClosing = 3
+        AnyDateClosing = Tiered
+        MonthEndClosing = SingleStep
     End Enum
 
 
@@ -3324,7 +3324,7 @@ Public Class Enums
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
         ComplianceMode = Compliance
         MaintenanceMode = Maintenance
-        Normal = 8
+        Normal = Maintenance
         Obligation = 9
         UnitListOnly = 10
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
@@ -3340,14 +3340,14 @@ Public Class Enums
         Inspector = 18
         Locations = 19
         MaintenanceItems = Maintenance
-        MaintenanceMapping = 20
+        MaintenanceMapping = Maintenance
         [Private] = 21
         Process = 22
         Properties = 23
         [Public] = 24
         Thunderbird = 25
         Violation = Compliance
-        ViolationMapping = 26
+        ViolationMapping = Compliance
         Violations = Compliance
         pmModeArchitectural = Architectural
         pmModeCollections = Delinquency
@@ -4772,30 +4772,30 @@ Public Class Enums
         PastDue
         All
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
-        AllViolations = 6
-        CheckViolations = 7
-        Commitments = 8
-        ComplianceViolations = 9
-        FixViolations = 10
-        ShowAllUnits = 11
+        AllViolations = None
+        CheckViolations = Monitored
+        Commitments = PastDue
+        ComplianceViolations = ServiceRequest
+        FixViolations = Open
+        ShowAllUnits = All
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
-        Aggregate = 12
+        Aggregate = All
         Closed = 13
-        Compliance = 14
-        Delinquent = 15
-        Expired = 16
-        Expiring = 17
-        Hidden = 18
-        Off = 19
-        Pending = 20
+        Compliance = Open
+        Delinquent = Monitored
+        Expired = PastDue
+        Expiring = Open
+        Hidden = None
+        Off = None
+        Pending = ServiceRequest
         Scheduled = 21
-        Unpaid = 22
+        Unpaid = Monitored
         ' Names the 005 (Caliber) files use.
-        NoColor = 23
-        OrangeOnly = 24
-        PurpleOnly = 25
-        RedOnly = 26
-        YellowOnly = 27
+        NoColor = None
+        OrangeOnly = Monitored
+        PurpleOnly = ServiceRequest
+        RedOnly = PastDue
+        YellowOnly = Open
     End Enum
 
 
