@@ -1740,7 +1740,7 @@ Public Class Enums
         TimeframeDefinitionChange
         Unlock
         ' Names the 005 (Caliber) files use.
-        ChargeFee = 19
+        ChargeFee = Fined
         EmailStatement = 20
         FeeCharged = Fined
         Letter = PrintedLetter
@@ -1755,7 +1755,7 @@ Public Class Enums
         AccountNotes = 30
         AccountStatement = 31
         AccountStatementCreated = 32
-        AccountStatementReprinted = 33
+        AccountStatementReprinted = ReprintedStatement
         AddToArchive = 34
         AdvanceStage = AdvancedStage
         Approval = 35
@@ -1765,7 +1765,7 @@ Public Class Enums
         LetterCreated = PrintedLetter
         LetterResent = ReprintedLetter
         Manual_stage = 39
-        MonetaryCharge = 40
+        MonetaryCharge = Fined
         Notification = 41
         Payoff_Statement_Generated = 42
         Print = 43
@@ -1775,19 +1775,19 @@ Public Class Enums
         PrintedDocument = 47
         PrintedStatement = StatementPrinted
         Process = 48
-        ReprintAccountStatement = 49
+        ReprintAccountStatement = ReprintedStatement
         ReprintAccountStatementACH = 50
         ReprintLetter = ReprintedLetter
         ReprintStatement = ReprintedStatement
         ResendLetter = 51
         Stage_Change = 52
-        Statement = 53
+        Statement = StatementPrinted
         StatementDue = 54
         StatementPaid = 55
         StatementSent = 56
         Statement_Generated = 57
         Statement_Generated_Lender_Paid = 58
-        Statement_email = 59
+        Statement_email = StatementEmailed
         TemporaryActivateProcess = 60
         Trust_Form_Letter = 61
     End Enum
