@@ -102,9 +102,10 @@ Public Class frmCDPaymentViewer
         ' reapplied to the new rows before the status form closes.
         chkShowVoids_CheckedChanged(Me, System.EventArgs.Empty)
 
-        ' Closing fStat ends the ShowDialog in LoadPaymentsThreaded, which then disposes it and
-        ' saves the settings (disposed here, inside its own modal loop, the dialog never returns under Mono).
+        ' Closing fStat ends the ShowDialog in LoadPaymentsThreaded, which then saves the
+        ' settings.
         fStat.Close()
+        fStat.Dispose()
         fStat = Nothing
 
         Application.DoEvents()
@@ -126,9 +127,7 @@ Public Class frmCDPaymentViewer
 
 
         fStat = New Common_Objects.frmStatus("Loading Payment Data...", True, False, False)
-        Dim status As Common_Objects.frmStatus = fStat
-        status.ShowDialog()
-        status.Dispose()
+        fStat.ShowDialog()
 
         SaveFormSettings()
     End Sub
