@@ -137,8 +137,8 @@ namespace EmailFactory
                 DelinquencyNotice = Delinquency,
                 // Names the 005 (Caliber) files use.
                 FormLetterWAttachment = 9,
-                FourthAccount = 10,
-                etAuto = 11,
+                FourthAccount = Statement,
+                etAuto = Statement,
                 // The old setting kinds the main window (005 frmMain) converts.
                 DELINQUENCY_GLOBAL = 12,
                 PASSWORD_RESET = 13,

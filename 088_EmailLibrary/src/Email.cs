@@ -30,12 +30,12 @@ namespace EmailLibrary
             // Names the 005 (Caliber) files use.
             Default = SendGrid,
             SmtpClient = 2,
-            _ingEmail = 3,
+            _ingEmail = SendGrid,
             // Names the 005 (Caliber) files use.
-            None = 4,
-            Caliber = 5,
+            None = SendGrid,
+            Caliber = SendGrid,
             // A sender whose provider was never chosen (005 frmMain).
-            Provider_NotSet = 6,
+            Provider_NotSet = SendGrid,
             NotSet = Provider_NotSet,
             // Names the program (005) uses: the same as a member above, or one no member above stands for.
             Unknown = Provider_NotSet,
@@ -92,10 +92,10 @@ namespace EmailLibrary
             User = 24,
             EmailType_Manager = 25,
             // Names the program (005) uses: the same as a member above, or one no member above stands for.
-            IMAP = 26,
+            IMAP = User,
             NotSet = 27,
             // The contact list (005 frmContacts) opens the mail form on the general email settings.
-            EmailSettings = 28,
+            EmailSettings = User,
             // Names the program's (005) delinquency, tree and delivery option forms use.
             DelinquencyLetters = Delinquency,
             EmailAlert = Email_Alert,
