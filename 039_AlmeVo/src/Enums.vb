@@ -912,10 +912,10 @@ Public Class Enums
         ' Names the 005 (Caliber) files use.
         BankingGLAccount = BankingGLAccountLinkID
         BillableAmount = BillableAmountToBill
-        BillableDDL = 18
-        DateObject = 19
-        DateObject2 = 20
-        Dollar = 21
+        BillableDDL = BillableLinkToUnit
+        DateObject = BankingBeginDate
+        DateObject2 = BankingMatureDate
+        Dollar = BankingInterestRate
         ReserveExpirationDate = ReserveExpiration
         ' Names the 005 (Caliber) files use.
         AllocationAmount = ReserveAllocation
@@ -939,17 +939,17 @@ Public Class Enums
         ReserveAsset = 2
         MaterialAsset = 3
         ' Names the 005 (Caliber) files use.
-        Real_Estate = 4
+        Real_Estate = BillableAsset
         ' Names the 005 (Caliber) files use.
         Banking = BankingAsset
         Billable = BillableAsset
         MaterialsAndSupplies = MaterialAsset
         Reserves = ReserveAsset
         ' Names the 005 (Caliber) files use.
-        Collateral = 5
-        Drawdown = 6
-        Fee = 7
-        Unit = 8
+        Collateral = ReserveAsset
+        Drawdown = BankingAsset
+        Fee = BillableAsset
+        Unit = MaterialAsset
     End Enum
 
     ''' <summary>
@@ -2510,7 +2510,7 @@ Public Class Enums
         Asset
         SubGroup
         ' Names the Common_Objects files use that no member above stands for.
-        Building
+        Building = CommonArea
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         Assets = Asset
         CommonAreas = CommonArea
@@ -2567,14 +2567,14 @@ Public Class Enums
         Name1 = FirstOwner
         Name2 = SecondOwner
         EntityName = Entity
-        Name1Only = 4
-        Name2Only = 5
-        Joint = 6
+        Name1Only = FirstOwner
+        Name2Only = SecondOwner
+        Joint = Both
         NotSet = 7
-        Both_First_Last = 8
-        First_First_Last = 9
-        Second_First_Last = 10
-        DefinedName = 11
+        Both_First_Last = Both
+        First_First_Last = FirstOwner
+        Second_First_Last = SecondOwner
+        DefinedName = Both
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         Company = EntityName
         DisplayName = DefinedName
@@ -2766,7 +2766,7 @@ Public Class Enums
         stEdited = Modified
         stNew = [New]
         ' Names the 005 (Caliber) files use.
-        Detail = 11
+        Detail = [New]
     End Enum
 
     ''' <summary>
@@ -3484,7 +3484,7 @@ Public Class Enums
         ' Names the 005 (Caliber) files use.
         Coupons = Coupon
         Form1096 = Irs1096
-        Forms1095 = 7
+        Forms1095 = Irs1096
         Misc = Irs1099Misc
         Nec = Irs1099Nec
         form1099Misc = Irs1099Misc
@@ -3512,19 +3512,19 @@ Public Class Enums
         OptimalOutsource = OptimalOutsourcing
         PPP = PagePerPage
         ' Names the BelteLin (070) files use.
-        AmericanInhouse = 7
-        VclIntegritySystems = 8
-        VclProthmanFilePrint = 9
+        AmericanInhouse = OptimalOutsourcing
+        VclIntegritySystems = PagePerPage
+        VclProthmanFilePrint = HOAMailers
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
-        ACT2 = 10
-        Alliance = 11
-        Direct = 12
-        Generic = 13
-        MailingDivison = 14
-        MultiService = 15
+        ACT2 = BankACount
+        Alliance = OptimalOutsourcing
+        Direct = LetterStream
+        Generic = LetterStream
+        MailingDivison = HOAMailers
+        MultiService = PagePerPage
         Signature = 16
         ' Names the 005 (Caliber) files use.
-        BankACountWorkFiles = 17
+        BankACountWorkFiles = BankACount
         PDF = 18
     End Enum
 
@@ -4756,7 +4756,7 @@ Public Class Enums
         ATY = GrossProceeds
         None = -1
         ' The 1099 detail report (089) reads the medical and legal threshold.
-        MedicalLegal = 4
+        MedicalLegal = GrossProceeds
         ' Names the 005 (Caliber) files use.
         Attorney = GrossProceeds
         Other = OtherIncome
