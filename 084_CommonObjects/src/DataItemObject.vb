@@ -19,14 +19,14 @@ Imports AlmeVo
         Unit
         Home
     ' Names the 005 (Caliber) files use.
-    Customer = 5
-    Investor = 6
-    Location = 7
+    Customer = Client
+    Investor = Group
+    Location = Division
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
         SubGroup = 8
         TypeGroup = 9
         ' Names the 005 (Caliber) files use.
-        CompanyHome = 10
+        CompanyHome = Home
     End Enum
 
     ''' <summary>
