@@ -149,12 +149,12 @@ Public Module Globals
 		' Names the 005 (Caliber) files use.
 		BillingRecord = BillingRecords
 		' The ACH definitions import the main window (005 frmMain) opens.
-		ACHDefinitions = 13
+		ACHDefinitions = ACH
 	    ' Names the program (005) uses: the same as a member above, or one no member above stands for.
 	    PostingCodeMaster = PostingCodes
-	    OwnerLot = 14
+	    OwnerLot = UnitsAndOwners
 		' Names the program (005) uses.
-		Associations = 15
+		Associations = Clients
 	End Enum
 
 	Public Enum TransformTypes
