@@ -336,7 +336,7 @@ Public Class FactSheetItem
         Time
         ' Names the program (005) uses.
         NoFormat = General
-        Percentage = 6
+        Percentage = [Integer]
         YesNo = [Boolean]
     End Enum
 
