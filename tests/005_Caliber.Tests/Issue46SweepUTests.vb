@@ -79,4 +79,37 @@ Public Class Issue46SweepUTests
         Assert.Equal({CInt(AlmeVo.Enums.ObjectTypes.Client) & "/1"}, stored.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & "/" & r(1)).ToArray())
     End Sub
 
+    ' Run Coupons > automated output with the client coupons assigned to Optimal Outsource (stored
+    ' provider 2): each home the chosen record bills gets a line in the provider's coupon list.
+    <Fact>
+    Public Sub ClientCouponRun_ToOptimalOutsource_WritesALineForEachHome()
+        Dim er As String = ""
+        Dim home As String = IO.Path.Combine(IO.Path.GetTempPath(), "coupon-tests-" & Guid.NewGuid().ToString("N"))
+        Dim oldHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        IO.Directory.CreateDirectory(home)
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", home)
+        Try
+            Assert.True(New CaliberData.ConnectionSettings With {.ConnectionString = mDB.Data.ConnectionString,
+                                                                 .ConnectionType = AlmeVo.Enums.ConnectionTypes.DirectOnly}.Save(er), er)
+            Dim ds As New DataSet
+            Assert.True(mDB.Data.SelectFill("EXEC [GetCouponEligibleClients] 1", "Clients", ds, er), er)
+            Assert.True(mDB.Data.SelectFill("EXEC [GetCouponEligibleBillingRecords]", "BR", ds, er), er)
+            Dim client As DataRow = ds.Tables("Clients").Select("ClientID = 1").Single()
+            Dim records As New ArrayList(ds.Tables("BR").Select("ClientID = 1").Select(Function(r) New SharedObjects.ClientBillingRecord(r, client, 1)).ToList())
+            Dim assignment As New ThirdPartyPrinting.Assignment() With {.PrintJobType = ThirdPartyPrinting.Assignment.PrintJobTypes.ClientCoupon}
+            assignment.Provider = New ThirdPartyPrinting.OptimalOutsource() With {.PrinterID = AlmeVo.Enums.PrintingProviders.OptimalOutsourcing}
+            Dim written As String
+            Using buffer As New IO.MemoryStream(), sw As New IO.StreamWriter(buffer)
+                Dim cco As New BelteLin.ClientCouponOutput(1, records, mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, False, Today, Today, 3)
+                Assert.True(cco.OutputFileForThirdPartyPrinting(er, True, Today, sw, assignment), er)
+                sw.Flush()
+                written = Text.Encoding.UTF8.GetString(buffer.ToArray())
+            End Using
+            Assert.All({"WCH-0001", "WCH-0002", "WCH-0003"}, Sub(a) Assert.Contains(a, written))
+        Finally
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", oldHome)
+            IO.Directory.Delete(home, True)
+        End Try
+    End Sub
+
 End Class
