@@ -167,7 +167,8 @@ Partial Public Class frmInvoiceViewer
 
     ''' <summary>
     ''' Gives the display text for a status, and "" for any status not listed. It must stay in step
-    ''' with GetStatus so that each listed status converts to text and back to itself. PostedToAP is
+    ''' with GetStatus so that each listed status converts to text and back to itself. PostedToAP (and
+    ''' PostedToGL, the status the viewer's rows carry for a posted invoice) is
     ''' shown as "Posted to GL".
     ''' </summary>
     Friend Shared Function GetStatusString(ByVal idx As AlmeVo.Enums.InvoiceStatuses) As String
@@ -176,7 +177,7 @@ Partial Public Class frmInvoiceViewer
             Case AlmeVo.Enums.InvoiceStatuses.Received : Return "Received"
             Case AlmeVo.Enums.InvoiceStatuses.Validated : Return "Validated"
             Case AlmeVo.Enums.InvoiceStatuses.OnHold : Return "On Hold"
-            Case AlmeVo.Enums.InvoiceStatuses.PostedToAP : Return "Posted to GL"
+            Case AlmeVo.Enums.InvoiceStatuses.PostedToAP, AlmeVo.Enums.InvoiceStatuses.PostedToGL : Return "Posted to GL"
             Case AlmeVo.Enums.InvoiceStatuses.APApproved : Return "AP Approved"
             Case AlmeVo.Enums.InvoiceStatuses.MgrApproved : Return "Manager Approved"
             Case AlmeVo.Enums.InvoiceStatuses.BoardApproved : Return "Board Approved"

@@ -475,7 +475,7 @@ Public Class frmInvoicePayments
                                 ' PaymentType1 here.
                                 Select Case Client.PaymentTypeID
                                     Case Enums.PaymentTypes.ACH_Manual : objPayment.ManualPayment = True : objPayment.PaymentType1 = Client.PaymentTypeID : boolCheckPayment = True
-                                    Case Enums.PaymentTypes.ACH_Transfer : objPayment.ManualPayment = True : objPayment.PaymentType1 = Client.PaymentTypeID : boolCheckPayment = True
+                                    Case Enums.PaymentTypes.ACH_Transfer, Enums.PaymentTypes.ACH : objPayment.ManualPayment = True : objPayment.PaymentType1 = Client.PaymentTypeID : boolCheckPayment = True
                                     Case Enums.PaymentTypes.Electronic_Manual : objPayment.ManualPayment = True : objPayment.PaymentType1 = Client.PaymentTypeID : boolCheckPayment = True
                                     Case Enums.PaymentTypes.Electronic_Web : objPayment.ManualPayment = True : objPayment.PaymentType1 = Client.PaymentTypeID : boolCheckPayment = True
                                     Case Enums.PaymentTypes.International_Wire : objPayment.ManualPayment = True : objPayment.PaymentType1 = Client.PaymentTypeID : boolCheckPayment = True

@@ -163,7 +163,7 @@ Partial Public Class frmPaymentViewerDetails
 
             ' Only cleared, final electronic payments with a provider payment ID get the
             ' proof-of-payment PDF. Everything else reads stored images from the database.
-            If curPayment.PaymentType1 = AlmeVo.Enums.PaymentTypes.AvidPayments AndAlso curPayment.AvidSubmissionStatus = "Cleared" AndAlso curPayment.AvidIsFinalState AndAlso curPayment.AvidPaymentID > 0 Then
+            If curPayment.PaymentType1 = AlmeVo.Enums.PaymentTypes.Avid AndAlso curPayment.AvidSubmissionStatus = "Cleared" AndAlso curPayment.AvidIsFinalState AndAlso curPayment.AvidPaymentID > 0 Then
                 bwAvidPoP = New System.ComponentModel.BackgroundWorker
                 bwAvidPoP.WorkerSupportsCancellation = True
                 bwAvidPoP.RunWorkerAsync()

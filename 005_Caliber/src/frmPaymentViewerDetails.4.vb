@@ -378,7 +378,7 @@ Partial Public Class frmPaymentViewerDetails
             sVoidComment = frmR.ReasonText
 
             ' Avid Funds Transfer Validations For Void
-            If curPayment.PaymentType1 = PaymentTypes.AvidFundsTransfer AndAlso (curPayment.AvidSubmissionStatus <> "PENDING" AndAlso curPayment.AvidSubmissionStatus <> "ERRORED" AndAlso curPayment.AvidSubmissionStatus <> String.Empty) Then
+            If curPayment.PaymentType1 = PaymentTypes.Avid AndAlso (curPayment.AvidSubmissionStatus <> "PENDING" AndAlso curPayment.AvidSubmissionStatus <> "ERRORED" AndAlso curPayment.AvidSubmissionStatus <> String.Empty) Then
                 ' The Windows zone id "Eastern Standard Time" also applies daylight saving, so the
                 ' 3pm cut-off follows local Eastern clock time all year.
                 Dim easternZone As TimeZoneInfo = TimeZoneInfo.FindSystemTimeZoneById("Eastern Standard Time") ' get eastern standard time time zone

@@ -183,7 +183,7 @@ Public Class frmRefund
         If Globals.gMgmtCO.EnableThirdPartyVendorPayments1 Then
             Dim oItem3 As New Common_Objects.ListItem
             oItem3.Text = "3rd Party Vendor"
-            oItem3.Value = PaymentTypes.ThirdParty
+            oItem3.Value = PaymentTypes.ThirdPartyVendor
             Me.cboRefundMethod.Items.Insert(0, oItem3)
         End If
 

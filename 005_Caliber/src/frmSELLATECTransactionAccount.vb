@@ -241,7 +241,7 @@ Partial Public Class frmMCBTransactionAccount
                     Dim sCheckQuery As String = ""
                     ' Central Disbursing invoices cannot be voided once CheckForCDPayments returns
                     ' a count above zero.
-                    If invoiceTransaction.InvoiceModel.PaymentTypeID = AlmeVo.Enums.PaymentTypes.CentralDispersing Then
+                    If invoiceTransaction.InvoiceModel.PaymentTypeID = AlmeVo.Enums.PaymentTypes.CentralDisbursing Then
                         sCheckQuery = "EXEC [CheckForCDPayments] " & xNullFunctions.iNull(invoiceTransaction.InvoiceModel.InvoiceID, 1, True)
                         Dim iSelectedRows As Integer = 0
                         DT.SelectScalarInteger(sCheckQuery, iSelectedRows)

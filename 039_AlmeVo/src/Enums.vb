@@ -1325,11 +1325,11 @@ Public Class Enums
         MailBillToClientCC = X
         FaxToClientAddress = F
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
-        Both = 5
-        CouponOnly = 6
-        Excluded = 7
-        Foreign = 8
-        MailOnly = 9
+        Both = B
+        CouponOnly = C
+        Excluded = X
+        Foreign = F
+        MailOnly = M
     End Enum
 
     ''' <summary>
@@ -3245,7 +3245,7 @@ Public Class Enums
         ' Names the program's (005) invoice payment forms use.
         None = 23
         ACH_Manual = 24
-        ACH_Transfer = ACH
+        ACH_Transfer = 25
         ' An alias may be the name ToString gives its value, so it carries its member's attributes.
         <Description("Avid")>
         <Custom(PAYMENT_TYPE_AP_VALUE, "1024")> Electronic_Manual = Avid

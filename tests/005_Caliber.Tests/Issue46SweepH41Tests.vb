@@ -1,0 +1,71 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+' Issue 46 sweep (PaymentTypes, InvoiceStatuses): jobs that showed the wrong text while an added enum
+' name stood where the program means an existing member, through the program's own forms on the
+' sample book.
+Public Class Issue46SweepH41Tests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+        Caliber.Globals.DT = mDB.Data
+        Common_Objects.Globals.DT = mDB.Data
+        Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
+        Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+        Caliber.Globals.gCore.LoadStubs()
+    End Sub
+
+    ' Import Billing Records > options: the payment type offered as 8, the value the options save, is
+    ' System Credit (the list's value is the name's position in the enum's names).
+    <Fact>
+    Public Sub BillingImportOptions_OfferSystemCreditAsItsOwnValue()
+        Dim ds As New DataSet
+        ds.Tables.Add("Clients").Columns.AddRange({New DataColumn("ClientID", GetType(Integer)), New DataColumn("ClientName"), New DataColumn("ClientCode")})
+        Using f As New Caliber.frmBillingRecordImportOptions("", New Caliber.BillingRecordImportOptions(), 0, ds)
+            Dim cbo = f.GetType().GetField("_cmbPaymentType", Any).GetValue(f)
+            Dim text As String = Nothing
+            For Each it In cbo.Items
+                If CInt(it.Value) = CInt(AlmeVo.Enums.PaymentTypes.SystemCredit) Then text = it.Text : Exit For
+            Next
+            Assert.Equal("System Credit", text)
+        End Using
+    End Sub
+
+    ' Invoice Viewer, filter "Posted to GL": an invoice posted to GL and not yet approved is listed with
+    ' its status "Posted to GL" (the viewer's rows carry PostedToGL for it).
+    <Fact>
+    Public Sub InvoiceViewer_ShowsAPostedInvoicesStatus()
+        Dim d As CaliberData.Data = mDB.Data
+        Dim inv As New APClasses.Invoice(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.ClientID = 1, .PayeeType = AlmeVo.Enums.ObjectTypes.Vendor, .PayeeID = 2,
+            .InvoiceNumber = "H41-P1", .InvoiceDate = New Date(2026, 3, 2), .DueDate = New Date(2026, 4, 1), .PostingDate = New Date(2026, 3, 2), .PaymentGLAccountID1 = 1,
+            .Received = True, .ReceivedDate = New Date(2026, 3, 2), .APPosted = True}
+        inv.LineItems.Add(New APClasses.InvoiceLineItem(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.Description = "Pool service", .Amount = 90D,
+            .Quantity = 1, .UnitPrice = 90D, .ExpenseGLAccountID = 8, .CostCenterID = 1, .PostingDate = inv.InvoiceDate})
+        inv.NewWorkFlowActions.Add(AlmeVo.Enums.WorkFlowActionTypes.APPosted)
+        Dim er As String = ""
+        Assert.True(inv.Save(er), er)
+        Dim shown As String() = Nothing
+        Sta.Run(Sub()
+                    Caliber.Globals.gUserSettingsPath = IO.Path.GetTempPath()
+                    Caliber.Globals.fMain = New Caliber.frmMain()
+                    Using tv As New Caliber.frmDXMainTreeView(), host As New Form(), viewer As New Caliber.frmInvoiceViewer()
+                        tv.uAdmin = New Caliber.ucAdmin() With {.fTV = tv}
+                        host.Controls.Add(tv.uAdmin)
+                        host.Show()
+                        GetType(Caliber.frmMain).GetProperty("mAdmin", Any).SetValue(Caliber.Globals.fMain, tv.uAdmin)
+                        tv.LoadControl()
+                        host.Controls.Add(viewer)
+                        viewer.bbcboFilters.EditValue = "Posted to GL"
+                        viewer.bbRefresh.PerformClick()
+                        shown = viewer.dgMain.AllRows.Select(Function(r) CStr(CType(r.Tag, DataRow)("InvoiceNumber")) & "|" & CStr(CType(r.Tag, DataRow)("StatusString"))).ToArray()
+                    End Using
+                End Sub)
+        Assert.Equal({"H41-P1|Posted to GL"}, shown)
+    End Sub
+End Class
