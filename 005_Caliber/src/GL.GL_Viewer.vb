@@ -246,14 +246,14 @@ Partial Public Class frmGLViewer
             ' start another open.
             Me.bbiView.Enabled = False
             If Me.dgMainGL.SelectedRows.Count > 0 Then
-                ' The stored Source number is used as a position in the GLSources name list, so it
-                ' matches the enum only while its values run 0, 1, 2… without gaps. A null Source
-                ' reads as 0, and a number past the last name throws.
-                Dim SourceText As String = System.Enum.GetNames(GetType(CaliberData.GeneralLedgerEntry.GLSources))(iNull(CType(Me.dgMainGL.SelectedRows(0).Tag, System.Data.DataRow).Item("Source"), 0)).Replace("CaliberData.GeneralLedgerEntry.GLSources.", "")
+                ' The stored Source number is compared as a GLSources value (the name list also holds
+                ' other names of the same values, so a position in it is not the value). A null
+                ' Source reads as 0.
+                Dim SourceValue As CaliberData.GeneralLedgerEntry.GLSources = CType(iNull(CType(Me.dgMainGL.SelectedRows(0).Tag, System.Data.DataRow).Item("Source"), 0), CaliberData.GeneralLedgerEntry.GLSources)
                 ' GL and OtherDep entries both open as journal entries.
-                If SourceText = "GL" Or SourceText = "OtherDep" Then
+                If SourceValue = CaliberData.GeneralLedgerEntry.GLSources.GL Or SourceValue = CaliberData.GeneralLedgerEntry.GLSources.OtherDep Then
                     OpenGLEntry()
-                ElseIf SourceText = "DepositEntry" Then
+                ElseIf SourceValue = CaliberData.GeneralLedgerEntry.GLSources.DepositEntry Then
                     OpenDepositEntryRecord()
                 Else
                     OpenTransactionRecord()

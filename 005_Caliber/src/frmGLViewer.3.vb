@@ -177,13 +177,12 @@ Partial Public Class frmGLViewer
                 If bbiDetails.Down Then
                     LoadDetails()
                 End If
-                ' GetNames returns names ordered by value, so indexing it by Source works only
-                ' while the enum values run 0, 1, 2 and so on with no gaps. A Source outside that
-                ' range throws here.
-                src = [Enum].GetNames(GetType(CaliberData.GeneralLedgerEntry.GLSources))(iNull(CType(dgMainGL.SelectedRows.Item(0).Tag, DataRow).Item("Source"), 0, True)).Replace("CaliberData.GeneralLedgerEntry.GLSources.", "")
+                ' The stored Source is compared as a GLSources value: the enum's name list holds
+                ' other names of the same values (APInvoice, Misc ...), so a position in it is not the value.
+                Dim srcValue As CaliberData.GeneralLedgerEntry.GLSources = CType(iNull(CType(dgMainGL.SelectedRows.Item(0).Tag, DataRow).Item("Source"), 0, True), CaliberData.GeneralLedgerEntry.GLSources)
                 ' Copy and reverse are offered only for GL and OtherDep postings, and only to
                 ' users who are not read-only.
-                If (src = "GL" Or src = "OtherDep") And Not mIsReadOnly Then
+                If (srcValue = CaliberData.GeneralLedgerEntry.GLSources.GL Or srcValue = CaliberData.GeneralLedgerEntry.GLSources.OtherDep) And Not mIsReadOnly Then
                     bbiCopyToJE.Enabled = True
                     bbiEdit.Enabled = True
                     bbiReverse.Enabled = True

@@ -68,4 +68,27 @@ Public Class Issue46SweepH41Tests
                 End Sub)
         Assert.Equal({"H41-P1|Posted to GL"}, shown)
     End Sub
+
+    ' Chart of accounts > View (frmGLViewer) on Harbor View Rentals' 1000 Operating Cash: a GL row
+    ' (Source GL, "Check 2001") lets an accounting user edit, reverse and copy it, as the viewer means
+    ' for GL and other-deposit entries.
+    <Fact>
+    Public Sub GLViewer_LetsAGLEntryBeEditedAndReversed()
+        Dim ds As New DataSet, er As String = ""
+        Assert.True(mDB.Data.SelectFill("EXEC LoadChartOfAccountsWithFY 2", "Accounts", ds, er), er)
+        Dim acct As New Common_Objects.Account(ds.Tables("Accounts").Select("AccountNumber = '1000'")(0), mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType)
+        Dim client As New Common_Objects.Client(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 2)
+        Dim enabled As Boolean() = Nothing
+        SharedObjects.Globals.gUsr.AddProp("Accounting Administrator") ' the role the viewer lets edit journal entries
+        Sta.Run(Sub()
+                    Caliber.Globals.gUserSettingsPath = IO.Path.GetTempPath()
+                    Using f As New Caliber.frmGLViewer()
+                        f.LoadForm(acct, client, True, Drawing.Point.Empty, New Drawing.Size(1000, 600))
+                        Dim grid = CType(f.GetType().GetField("_dgMainGL", Any).GetValue(f), ControlsLib.DJDataGridView)
+                        grid.SelectRow(grid.AllRows.First(Function(r) CStr(CType(r.Tag, DataRow)("Description")).StartsWith("Check 2001")))
+                        enabled = {f.bbiEdit.Enabled, f.bbiReverse.Enabled, f.bbiCopyToJE.Enabled}
+                    End Using
+                End Sub)
+        Assert.Equal({True, True, True}, enabled)
+    End Sub
 End Class

@@ -30,8 +30,8 @@ Public Class GeneralLedgerEntry
         ARProcess = ACPayments + 2
     ' Names the 005 (Caliber) files use.
     ARReversal = 8
-    GLReconciliation = 9
-    ManualGLEntry = 10
+    GLReconciliation = BankRec
+    ManualGLEntry = GL
     System = 11
         ' Names the 005 (Caliber) files use.
         AccountsReceivable = AR
