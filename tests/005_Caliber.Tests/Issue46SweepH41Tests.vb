@@ -91,4 +91,41 @@ Public Class Issue46SweepH41Tests
                 End Sub)
         Assert.Equal({True, True, True}, enabled)
     End Sub
+
+    ' Enter Journal Entry Batch (frmMultiJEs): a Willow Creek HOA entry, 1000 Operating Cash debit and 5000 Landscaping
+    ' credit, is posted as a GL journal entry (Source GL), the source the GL viewer shows as "GL" and lets edit and reverse.
+    <Fact>
+    Public Sub JournalEntryBatch_PostsItsLinesAsGLEntries()
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmMultiJEs(), answerer As New Timer With {.Interval = 300, .Enabled = True}
+                        AddHandler answerer.Tick, Sub()
+                                                      For Each d As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToArray()
+                                                          d.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Visible AndAlso {"OK", "Yes"}.Contains(b.Text.Replace("&", "")))?.PerformClick()
+                                                      Next
+                                                  End Sub
+                        f.Show()
+                        Application.DoEvents()
+                        Dim grid = CType(f.GetType().GetField("_dgMain", Any).GetValue(f), DataGridView)
+                        Dim typeIn = Sub(row As Integer, col As Integer, value As String)
+                                         grid.CurrentCell = grid.Rows(row).Cells(col)
+                                         grid.BeginEdit(True)
+                                         If TypeOf grid.EditingControl Is ComboBox Then CType(grid.EditingControl, ComboBox).SelectedItem = value Else grid.EditingControl.Text = value
+                                         grid.EndEdit()
+                                         Application.DoEvents()
+                                     End Sub
+                        For Each line In {({"5000 - Landscaping", "", "125"}), ({"1000 - Operating Cash", "125", ""})}
+                            Dim r = grid.NewRowIndex
+                            typeIn(r, 0, "Willow Creek HOA")
+                            typeIn(r, 2, line(0))
+                            If line(1) <> "" Then typeIn(r, 3, line(1)) Else typeIn(r, 4, line(2))
+                            typeIn(r, 5, "H41-JE")
+                            typeIn(r, 6, "1 - Operating")
+                        Next
+                        CType(f.GetType().GetField("_btnSave", Any).GetValue(f), Button).PerformClick()
+                        Application.DoEvents()
+                    End Using
+                End Sub)
+        Dim posted = mDB.Read("SELECT a.AccountNumber, g.Source FROM GeneralLedger g JOIN Accounts a ON a.AccountID = g.AccountID WHERE g.Description = ? ORDER BY 1", "H41-JE")
+        Assert.Equal({"1000|2", "5000|2"}, posted.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & "|" & r(1)).ToArray())
+    End Sub
 End Class
