@@ -2,9 +2,9 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Issue 46 sweep (PaymentTypes, InvoiceStatuses): jobs that showed the wrong text while an added enum
-' name stood where the program means an existing member, through the program's own forms on the
-' sample book.
+' Issue 46 sweep (PaymentTypes, InvoiceStatuses, GLSources): jobs that took the wrong branch while an
+' added enum name stood where the program means an existing member, or a list read by position in
+' the enum's names, through the program's own forms on the sample book.
 Public Class Issue46SweepH41Tests
     Implements IClassFixture(Of LocalDatabase)
 
