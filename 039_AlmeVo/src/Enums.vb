@@ -3193,11 +3193,18 @@ Public Class Enums
         TBD = -8 ' when PaymentType is To be determined ie scheduled payment
         <Description("Veltalix")>
         <Custom(PAYMENT_TYPE_AP_VALUE, "512")> Veltalix = -9
+        ' Electronic_Web and Electronic_Manual (below) stand where they do so that ToString of their
+        ' values (the invoice viewer's Payment Type) still gives Veltalix and Avid: Mono names a value
+        ' by a search of all names sorted by value, and where an alias stands decides which it finds.
+        <Description("Veltalix")>
+        <Custom(PAYMENT_TYPE_AP_VALUE, "512")> Electronic_Web = Veltalix
         <Description("Avid")>
         <Custom(PAYMENT_TYPE_AP_VALUE, "1024")> Avid = -10
         FrontEndEDI = 35
         ' Names the AP classes (035, 073) use that no member above stands for.
         ManualExistingSeries = -2
+        <Description("Avid")>
+        <Custom(PAYMENT_TYPE_AP_VALUE, "1024")> Electronic_Manual = Avid
         Undefined = -12
         PostingBatchCheck = -13
         CreditMemoSelection = -14
@@ -3246,11 +3253,6 @@ Public Class Enums
         None = 23
         ACH_Manual = 24
         ACH_Transfer = 25
-        ' An alias may be the name ToString gives its value, so it carries its member's attributes.
-        <Description("Avid")>
-        <Custom(PAYMENT_TYPE_AP_VALUE, "1024")> Electronic_Manual = Avid
-        <Description("Veltalix")>
-        <Custom(PAYMENT_TYPE_AP_VALUE, "512")> Electronic_Web = Veltalix
         International_Wire = 28
         Letter_Of_Credit = 29
         Wire_Overseas = 30
