@@ -764,7 +764,7 @@ Public Class Enums
         BatchProcessing = 18
         CheckImage = 19
         PostChargebacks = 20
-        ReportID = 21
+        ReportID = LockboxProcess
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
         AccountRequest = AccountingRequest
         AccountRequestResponse = AccountingRequestResult
@@ -1191,17 +1191,17 @@ Public Class Enums
         AccountsPayableClosingDate = AP
         GeneralLedgerClosingDate = GL
         ' Names the BelteLin (070) files use.
-        Standard = 4
+        Standard = AR
         ' The names the main window (005 frmMain) gives the receivable and monthly closings.
         Receivable = AR
         Monthly = GL
         ' Names the 005 (Caliber) files use.
-        ARClosed = 5
-        ApplyPayments = 6
-        Books = 7
-        EndOfDay = 8
-        Regular = 9
-        Success = 10
+        ARClosed = AR
+        ApplyPayments = GL
+        Books = GL
+        EndOfDay = AR
+        Regular = AR
+        Success = AR
         acAPClosing = AP
         acARClosing = AR
         acGLClosing = GL
@@ -1209,14 +1209,14 @@ Public Class Enums
         ARClosing = AR
         Accounts_Receivable = AR
         ' Names the 005 (Caliber) files use.
-        ARClose = 11
-        A_RClosed = 12
-        Applications = 13
-        MGLClosing = 14
-        Month = 15
+        ARClose = AR
+        A_RClosed = AR
+        Applications = AR
+        MGLClosing = GL
+        Month = AR
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
-        Central = 16
-        MonthEnd = 17
+        Central = AR
+        MonthEnd = GL
         ' More names the 005 forms (g4's) give the closings.
         ARSettlement = AR
         Accounting = GL
@@ -1578,10 +1578,10 @@ Public Class Enums
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
         ARTrust = 8
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
-        ASPCopy = 9
-        ASPOneBank = 10
-        CaliberASPMultiUser = 11
-        CaliberASPSingleUser = 12
+        ASPCopy = ASP_Full
+        ASPOneBank = ASP_Express
+        CaliberASPMultiUser = ASP_Full
+        CaliberASPSingleUser = ASP_Express
     End Enum
 
     ''' <summary>
@@ -3117,7 +3117,7 @@ Public Class Enums
         ALL ' To allow, but not count on, all options selected.
         Photo = 7
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
-        Checkboxes = 8
+        Checkboxes = ALL
         ' Names the 005 (Caliber) files use.
         Entirely = ALL
     End Enum
@@ -4626,7 +4626,7 @@ Public Class Enums
         ByStartDate = StartDate
         ByMailingAddress = MailingAddress
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
-        UnitNumber = 6
+        UnitNumber = LotNumber
         ' Names the 005 (Caliber) files use.
         OwnerName = OwnerLastName
     End Enum
@@ -4869,8 +4869,8 @@ Public Class Enums
         Receipt
         Check
         Transfer
-        ' Names the Common_Objects files use that no member above stands for.
-        BillPayment
+        ' The name Common_Objects tests for the deposit the GL viewer passes (0).
+        BillPayment = Deposit
     End Enum
 
     Public Enum UserSettingTypes
@@ -5217,7 +5217,7 @@ Public Class Enums
 
     ''' <summary>Cost center ids that stand for a rule, not a cost center: ClientCC_UseGroup takes the group's.</summary>
     Public Enum CostCenterSpecialValues
-        ClientCC_UseGroup = -2
+        ClientCC_UseGroup = -1
     End Enum
 
     ' The areas the 005 (Caliber) files time their methods under (LoggingService.PerfTimer).

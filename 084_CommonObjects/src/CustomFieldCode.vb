@@ -33,7 +33,7 @@ Public Class CustomFieldCode
         Image = 1
         Link = 2
         ' Names the 005 (Caliber) files use.
-        dynamic = 3
+        dynamic = Link
     End Enum
 
     Public Enum LinkTypes
