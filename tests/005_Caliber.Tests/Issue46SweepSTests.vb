@@ -92,4 +92,19 @@ Public Class Issue46SweepSTests
         Assert.StartsWith("You are attempting to post a transaction into a closed accounting period.", asked)
         Assert.Contains("$200.00", balance)
     End Sub
+
+    ' Generate Sign-in Sheet on Willow Creek HOA with no saved sheet settings: the options open with
+    ' the default sort (SortByTypes.UnitNumber, now LotNumber) ticked as Lot Number.
+    <Fact>
+    Public Sub SignInSheetOptions_NewSettings_TickLotNumber()
+        Dim lot As Boolean = False
+        Sta.Run(Sub()
+                    Caliber.Globals.gUserSettingsPath = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "signin46-" & Guid.NewGuid().ToString("N"))).FullName & IO.Path.DirectorySeparatorChar
+                    Using f As New Caliber.frmSignInSheetOptions(1, "Willow Creek HOA")
+                        f.Show()
+                        lot = CType(Member(f, "rSortLotNumber"), RadioButton).Checked
+                    End Using
+                End Sub)
+        Assert.True(lot)
+    End Sub
 End Class
