@@ -169,11 +169,11 @@ Public Class Enums
         Action = PlaceHolderStep
         ' Names the 005 (Caliber) files use.
         Approval = Board_Approval
-        Financial_Subordination = 7
-        Receive_Conditions_of_Approval = 8
-        Record_Letter = 9
-        Send_Conditions_of_Approval = 10
-        Set_Conditions_of_Approval = 11
+        Financial_Subordination = Charge_Fee
+        Receive_Conditions_of_Approval = Upload_Document
+        Record_Letter = Send_Letter
+        Send_Conditions_of_Approval = Send_Document
+        Set_Conditions_of_Approval = PlaceHolderStep
     End Enum
 
     Public Enum AccountRequestStatuses
@@ -827,14 +827,14 @@ Public Class Enums
         AssessFeeStep = 29
         BoardApproved = BoardApproval
         ChangeStatus = 31
-        Clear_Printed_Letter = 32
+        Clear_Printed_Letter = PrintedTemplate
         ClearedVotes = 33
         CompleteStep = CompletedStep
         CompletedDocUpload = 35
         CompletedStep = 36
-        Create_Email_Letter = 37
-        Create_Printed_Letter = 38
-        Create_Refund_Transaction = 39
+        Create_Email_Letter = EmailedLetter
+        Create_Printed_Letter = PrintedDocument
+        Create_Refund_Transaction = FeeCharged
         CreatedProcess = Created
         EmailSent = 41
         EmailedTemplate = EmailedLetter
@@ -846,11 +846,11 @@ Public Class Enums
         PrintedLetter = PrintedTemplate
         ReadyToEmailDocument = 49
         ReadyToEmailTemplate = 50
-        Receive_Letter = 51
+        Receive_Letter = EmailedLetter
         Record_Start_Date = 52
         ScheduleTask = 53
         SetTaskDueDate = 54
-        Set_Attached_Document = 55
+        Set_Attached_Document = PrintedTemplate ' the upload step stores its own step type (3) as the action type
         Set_Building_Approval = BoardApproval
         UpdateInformation = 57
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
@@ -879,7 +879,7 @@ Public Class Enums
         ' Names the 005 (Caliber) files use.
         AddNote = 13
         ArchitecturalDocumentReady = ReadyToPrintDocument
-        ArchitecturalDocumentSent = 15
+        ArchitecturalDocumentSent = PrintedDocument
         ArchitecturalLetter = ReadyToSendLetter
         ArchitecturalLetterPrinted = PrintedLetter
         Documents_Opened = 18
@@ -887,9 +887,9 @@ Public Class Enums
         [Print] = 20
         Review_Invoice = 21
         StageAdvanced = AdvancedStage
-        StageChanged = 23
+        StageChanged = AdvancedStage
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
-        Letter = 24
+        Letter = PrintedLetter
     End Enum
 
     Public Enum AssetFieldTypes
@@ -1968,7 +1968,7 @@ Public Class Enums
         ' Names the 005 (Caliber) files use.
         HTML = 4
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
-        EMAIL = 5
+        EMAIL = PDF
     End Enum
 
 
@@ -2431,7 +2431,7 @@ Public Class Enums
         ' Contact types the data import (019) reads mail matrix defaults for.
         Engineer
         Everyone
-        Occupant
+        Occupant = NonOwner
     End Enum
 
     Public Enum MVCMappingTypes
@@ -2465,7 +2465,7 @@ Public Class Enums
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
         Reprint = ReprintedWorkOrder
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
-        Letter_Sent = 9
+        Letter_Sent = Letter
         ' The names the maintenance problem form (005 frmProblem) logs actions under.
         Added = Created
         StatusChanged = ChangedStatus
@@ -2474,7 +2474,7 @@ Public Class Enums
         Sent_Letter = Letter
         SendingForPrinting = ReadyToSendWorkOrder
         ' Names the 005 (Caliber) files use.
-        Closed = 10
+        Closed = ChangedStatus
     End Enum
 
     ''' <summary>
@@ -2620,7 +2620,7 @@ Public Class Enums
         PublicHomeowner
         ' Note types the invoice entry part (024) names that no member above stands for.
         GeneralNote
-        Miscellaneous
+        Miscellaneous = GeneralNote
         ' Other names the document control (037) gives these types (new members go above these).
         None = Undefined
         RFUnit = Unit
@@ -2638,13 +2638,13 @@ Public Class Enums
         UnitGeneral = Unit
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
         Note = GeneralNote
-        ART = 27
+        ART = UnitAccount
         ParkingPermit = 28
         Transfer = 29
         UnitPermit = 30
         ' Names the 005 (Caliber) files use.
-        AP = 31
-        Accounting = 32
+        AP = GeneralNote
+        Accounting = UnitAccount
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         Account = UnitAccount
         PrimaryContact = 33
@@ -2652,7 +2652,7 @@ Public Class Enums
         ' The names the maintenance problem and notes forms (005) use.
         Problem = Maintenance
         txtNote = GeneralNote
-        Toolbox = Miscellaneous
+        Toolbox = Client
     End Enum
 
     ''' <summary>
@@ -4956,7 +4956,7 @@ Public Class Enums
         NextFollowUpDateChanged = ChangedDeadline
         StatusChanged = ChangedStatus
         ViolationStarted = Created
-        FineAssessedManually = 12
+        FineAssessedManually = Fined
         FollowUp = 13
         INVC_SENT = 14
         LeinFee = 15
@@ -4964,9 +4964,9 @@ Public Class Enums
         StageEntered = 17
         TakeFineAction = 18
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
-        LetterGenerated = 19
+        LetterGenerated = PrintedLetter
         ' Names the 005 (Caliber) files use.
-        Closed = 20
+        Closed = ChangedStatus
     End Enum
 
     ''' <summary>

@@ -543,11 +543,11 @@ Public Class PicRec
 	    ' Names the program (005) uses: the same as a member above, or one no member above stands for.
 	    Image = Picture
 	    Photo = Picture
-	    Violation = 3
+	    Violation = Picture
 	    ' The kinds the maintenance problem form (005 frmProblem) files under.
 	    VoiceRecord = Recording
-	    Maintenance = 4
-	    General = 5
+	    Maintenance = Picture
+	    General = Picture
 	End Enum
 
 	''' <summary>
