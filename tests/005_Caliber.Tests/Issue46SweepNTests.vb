@@ -93,4 +93,56 @@ Public Class Issue46SweepNTests
                 End Sub)
         Assert.DoesNotContain(stepID, LoadArcItem(id).StepActions.Select(Function(a) a.StepID))
     End Sub
+    ' New Invoice Entry (Willow Creek HOA, Greenway Landscaping): a note added on the invoice's Notes
+    ' tab is listed there when the saved invoice is opened again (the tab saved its notes as
+    ' Miscellaneous, its own 19, and loads them as GeneralNote).
+    <Fact>
+    Public Sub InvoiceEntryNote_IsListedWhenTheInvoiceIsOpenedAgain()
+        GetType(AP___Invoice_Entry.frmInvoiceEntry).Assembly.GetType("AP___Invoice_Entry.Globals").GetProperty("DT").SetValue(Nothing, mDB.Data)
+        GetType(Global.Notes.frmNote).Assembly.GetType("Notes.Globals").GetProperty("DT").SetValue(Nothing, mDB.Data)
+        Dim notes As String() = Nothing
+        Sta.Run(Sub()
+                    Caliber.Globals.gCore.LoadStubs()
+                    Using f As New AP___Invoice_Entry.frmInvoiceEntry(AP___Invoice_Entry.frmInvoiceEntry.EntryType.Invoice, 0, 0, SharedObjects.Globals.gUsr, False, Nothing),
+                          answerer As New Timer With {.Interval = 300, .Enabled = True}
+                        AddHandler answerer.Tick, Sub()
+                                                      For Each d In Application.OpenForms.OfType(Of Global.Notes.frmNote)().Where(Function(x) x.Visible).ToArray()
+                                                          Member(d, "txtNote").Text = "Vendor asked for net 30"
+                                                          Member(d, "btnSave").PerformClick()
+                                                      Next
+                                                  End Sub
+                        f.Show()
+                        Dim clients = CType(Member(f, "cboClients"), AP___Invoice_Entry.InvoiceEntryGridLookup)
+                        Dim vendors = CType(Member(f, "cboVendors"), AP___Invoice_Entry.InvoiceEntryGridLookup)
+                        Dim methods = CType(Member(f, "cboPaymentMethods"), ControlsLib.BMComboBox)
+                        WaitFor(Function() clients.Properties.DataSource IsNot Nothing)
+                        clients.EditValue = 1
+                        WaitFor(Function() vendors.Properties.DataSource IsNot Nothing)
+                        vendors.EditValue = 1
+                        WaitFor(Function() methods.Text <> "")
+                        Member(f, "txtInvoiceNumber").Text = "S43-N1"
+                        Dim view = CType(CType(Member(f, "dgILIS"), ControlsLib.BMDataGridView).MainView, DevExpress.XtraGrid.Views.Grid.GridView)
+                        view.FocusedRowHandle = 0
+                        view.SetRowCellValue(0, view.Columns("Description"), "Mowing")
+                        view.SetRowCellValue(0, view.Columns("Expense GL Account"), 8)
+                        view.SetRowCellValue(0, view.Columns("Amount"), 120D)
+                        view.SetRowCellValue(0, view.Columns("Cost Center"), 1)
+                        f.GetType().GetMethod("bbiNewNote_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
+                        Member(f, "btnSave").PerformClick()
+                        WaitFor(Function() CType(Member(f, "curInvoice"), APClasses.Invoice).InvoiceID > 0)
+                        Using g As New AP___Invoice_Entry.frmInvoiceEntry(0, 1, CType(Member(f, "curInvoice"), APClasses.Invoice).InvoiceID, SharedObjects.Globals.gUsr, False, Nothing)
+                            g.Show()
+                            Dim grid = CType(Member(g, "dgNotes"), ControlsLib.DJDataGridView)
+                            WaitFor(Function() grid.AllRows.Count > 0)
+                            notes = grid.AllRows.Select(Function(r) CType(r.Tag, CommonClasses.Note).NoteText).ToArray()
+                        End Using
+                    End Using
+                End Sub)
+        Assert.Equal({"Vendor asked for net 30"}, notes)
+    End Sub
+
+    Private Shared Sub WaitFor(condition As Func(Of Boolean))
+        Dim giveUp = Date.Now.AddSeconds(30)
+        Do Until condition() OrElse Date.Now > giveUp : Application.DoEvents() : Threading.Thread.Sleep(20) : Loop
+    End Sub
 End Class
