@@ -41,11 +41,11 @@ Partial Public Class frmChangeClientDetailsInfo
 
             txtLegalName.Text = .LegalName
 
-            ' The radio order does not follow the enum: Billing is index 0, Physical is 1 and
-            ' Official is 2. An unrecognised SameAs value leaves the designer's selection in
-            ' place.
+            ' The radio order does not follow the enum: Billing (same as official) is index 0,
+            ' Physical (same as management company) is 1 and Unique is 2. An unrecognised SameAs
+            ' value leaves the designer's selection in place.
             Select Case .SameAs
-                Case Common_Objects.Client.SameAsTypes.OfficialAddress
+                Case Common_Objects.Client.SameAsTypes.UniqueAddress
                     rdoAddressTypes.SelectedIndex = 2
                 Case Common_Objects.Client.SameAsTypes.BillingAddress
                     rdoAddressTypes.SelectedIndex = 0
@@ -68,7 +68,7 @@ Partial Public Class frmChangeClientDetailsInfo
             chkExtend.Checked = .ExtendAddressToUnits
 
             ' The billing fields are filled only when index 2 was chosen above, which means SameAs
-            ' is OfficialAddress. For every other value they keep their designer contents.
+            ' is UniqueAddress. For every other value they keep their designer contents.
             If rdoAddressTypes.SelectedIndex = 2 Then
                 'Billing
                 txtBillingAddress1.Text = .BillingAddress1

@@ -779,7 +779,7 @@ Public Class Enums
         DateThenPostingCode = 1
         yOldestToNewest = DateThenPostingCode
         ' Names the BelteLin (070) files use.
-        PrecedencePlusDate = 2
+        PrecedencePlusDate = PostingCodeThenDate
         ' Names the 005 (Caliber) files use.
         PostingDate = DateThenPostingCode
         Precedence = PostingCodeThenDate
@@ -1030,13 +1030,13 @@ Public Class Enums
         RentalAmount = -4
         PercentBilling = -5
         ' Names the 005 (Caliber) files use.
-        AmountXValue = 1
+        AmountXValue = BillingValue
         ByBillingValue = BillingValue
         ByPercent = PercentBilling
         ByRentalAmount = RentalAmount
         EvenDistribution = EvenDist
         Fixed_Amounts = Fixed
-        PercentOfTotalBillingRecords = 7
+        PercentOfTotalBillingRecords = PercentBilling
         Post_Based_On_Percent_Of_Revenue = 8
         SquareFoot = SQFT
         [Static] = 10
@@ -1048,10 +1048,10 @@ Public Class Enums
         AllUnits1 = 1
         Exceptions = 2
         ' Names the 005 (Caliber) files use.
-        ItemsReport = 3
-        PrintAllTransactions = 4
+        ItemsReport = AllUnits1
+        PrintAllTransactions = AllUnits1
         PrintNextRun = NextRun
-        RecordPreview = 6
+        RecordPreview = NextRun
         RunExceptions = Exceptions
     End Enum
 
@@ -1754,7 +1754,7 @@ Public Class Enums
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         AccountNotes = 30
         AccountStatement = 31
-        AccountStatementCreated = 32
+        AccountStatementCreated = StatementPrinted
         AccountStatementReprinted = ReprintedStatement
         AddToArchive = 34
         AdvanceStage = AdvancedStage
@@ -1769,7 +1769,7 @@ Public Class Enums
         Notification = 41
         Payoff_Statement_Generated = 42
         Print = 43
-        PrintAccountStatement = 44
+        PrintAccountStatement = StatementPrinted
         PrintDocument = 45
         PrintLetter = PrintedLetter
         PrintedDocument = 47
@@ -1799,7 +1799,7 @@ Public Class Enums
         OpenDelinquentAmount = 0
         TotalOpenAmount = 1
         ' Names the Common_Objects files use that no member above stands for.
-        Fixed = 2
+        Fixed = OpenDelinquentAmount
         ' Names the 005 (Caliber) files use.
         TotalAmount = TotalOpenAmount
     End Enum
@@ -1831,7 +1831,7 @@ Public Class Enums
         ' Names the 005 (Caliber) files use.
         Specific = UseSpecified
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
-        AlwaysUsePrimaty = 2
+        AlwaysUsePrimaty = UseSpecified
         None = 3
         Same_Cost_Center_As_Transaction = UseCharge
         UseSingleCostCenter = UseSpecified
@@ -2055,14 +2055,14 @@ Public Class Enums
         [Delinquency]
         [Billing]
         ' Names the Common_Objects files use that no member above stands for.
-        Suspend
-        [nothing]
+        Suspend = [Billing]
+        [nothing] = [Delinquency]
         ' Names the report files (089) use.
         DelinquencyException = [Delinquency]
         BillingException = [Billing]
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
-        AccountException = 4
-        LateFee = 5
+        AccountException = [Delinquency]
+        LateFee = [Delinquency]
     End Enum
 
     Public Enum FTPEncryptionTypes
@@ -2552,7 +2552,7 @@ Public Class Enums
         ' The names the mass reversal options (005 forms) use.
         OriginalPostingDates = OriginalDateIgnoreClosedPeriods
         SpecificPostingDate = SpecifiedDate
-        LastClosingDate = 6
+        LastClosingDate = OriginalDateRespectClosedPeriods
     End Enum
 
     ''' <summary>

@@ -500,7 +500,7 @@ Public Class BillingRecord
         ' Names the 005 (Caliber) files use.
         Default_Type = RentalUnits
         GroupSelection = RentalGroups
-        Group_Invoicing = 2
+        Group_Invoicing = RentalGroups
     End Enum
 
     Enum RoundingOptions

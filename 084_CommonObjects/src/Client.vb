@@ -26,8 +26,8 @@ Public Class Client
         OfficialAddress
         ManagementCompanyAddress
         ' Names the 005 (Caliber) files use.
-        BillingAddress = 3
-        PhysicalAddress = 4
+        BillingAddress = OfficialAddress
+        PhysicalAddress = ManagementCompanyAddress
         Different = [Nothing]
         Unique = [Nothing]
         UniqueAddress = [Nothing]
