@@ -975,10 +975,21 @@ LANGUAGE sql AS $$
   WHERE r.UnitAccountID = p_unitaccountid AND NOT r.IsDeleted ORDER BY r.DelinquencyDate DESC;
 $$;
 
--- Delinquency.Actions: the actions taken on a delinquency (DelinquencyAction(row)).
+-- Delinquency.Actions: the actions taken on a delinquency (DelinquencyAction(row)): those
+-- DelinquencyAction.Save links to it (SaveDelinquencyActionLink), with the letter template's name.
 CREATE OR REPLACE FUNCTION LoadDelinquencyActions(p_delinquencyid integer)
-RETURNS SETOF DelinquencyActions LANGUAGE sql AS $$
-  SELECT * FROM DelinquencyActions WHERE DelinquencyID = p_delinquencyid AND NOT COALESCE(IsDeleted, false) ORDER BY ActionDate, DelinquencyActionID;
+RETURNS TABLE (DelinquencyActionID integer, DelinquencyID integer, StageID integer, ActionType integer, Action varchar, ActionDate timestamp,
+               FeeAmount numeric(19,4), TemplateID integer, TemplateName varchar, MailingType integer, BatchID integer, SendLetter boolean,
+               SendStatement boolean, IncludeCoupon boolean, CollateStatementsAndLetters boolean, OverrideMailMatrix boolean,
+               SendToAllAddressess boolean, StatementNote text, StatementBeginDate timestamp, StatementDueDate timestamp,
+               StatementRunDate timestamp, IsDeleted boolean, UseLastZeroBalanceDate boolean)
+LANGUAGE sql AS $$
+  SELECT a.DelinquencyActionID, p_delinquencyid, a.StageID, a.ActionType, a.Action, a.ActionDate, a.FeeAmount, a.TemplateID, t.Name::varchar,
+         a.MailingType, a.BatchID, a.SendLetter, a.SendStatement, a.IncludeCoupon, a.CollateStatementsAndLetters, a.OverrideMailMatrix,
+         a.SendToAllAddressess, a.StatementNote, a.StatementBeginDate, a.StatementDueDate, a.StatementRunDate, a.IsDeleted, a.UseLastZeroBalanceDate
+  FROM DelinquencyActions a LEFT JOIN Templates t ON t.TemplateID = a.TemplateID
+  WHERE (a.DelinquencyID = p_delinquencyid OR EXISTS (SELECT 1 FROM LinkActionToDelinquency l WHERE l.DelinquencyActionID = a.DelinquencyActionID AND l.DelinquencyID = p_delinquencyid))
+    AND NOT COALESCE(a.IsDeleted, false) ORDER BY a.ActionDate, a.DelinquencyActionID;
 $$;
 
 -- Delinquency.Charges / frmDelinquency: the charges of a delinquency with what is still owed.
