@@ -3377,19 +3377,19 @@ Public Class Enums
         WebsterBank = 9
         CaliberDefaultExpanded = 10
         BankUnited = 11
-        ' Names the Common_Objects files use that no member above stands for.
-        CalBELAlt = 12
-        CalBELExtended = 13
+        ' Names the Common_Objects files use (its bank list shows CalBELAlt as "Caliber Default", CalBELExtended as "Caliber Default - Expanded").
+        CalBELAlt = CaliberDefault
+        CalBELExtended = CaliberDefaultExpanded
         Columbia = 14
-        CommunityAssociationBank = 15
+        CommunityAssociationBank = CABBank1 ' CAB: the lockbox and scan line lists show CABBank as "Community Association Bank"
         FirstCitizens = 16
         SmartStreet = 17
-        ' Names the BelteLin (070) files use.
-        ACB = 18
+        ' Names the BelteLin (070) files use: the file layouts of Association Capital Bank and Community Association Bank (CAB).
+        ACB = AssociationCapitalBank
         ACHCommaDelimited = 19
-        CABFixedLen = 20
+        CABFixedLen = CABBank1
         FAB = 21
-        NoSetup = 22
+        NoSetup = NONE ' "no Positive Pay setup": the banks that make files are those of a type above 0
     End Enum
 
     Public Enum PostingCodeTypes
@@ -5182,8 +5182,8 @@ Public Class Enums
         GroupPrefix = AutoWithGroupCodePrefix
         GroupPrefixSetting = AutoWithGroupCodePrefix
         NoPrefixSetting = AutoWithNoPrefix
-        NoSetting = [Global]
-        None = Manual
+        NoSetting = Manual ' the form saves its Manual choice as NoSetting
+        None = AutoWithNoPrefix ' and loads None as its no-prefix choice
         ' Names the 005 (Caliber) files use.
         EnableNominalLength = 6
     End Enum

@@ -257,7 +257,7 @@ Public Sub LoadPositivePayTypes(ByRef cmb As BMComboBox)
     cmb.Items.Clear()
     Dim positivePayOutputTypes As AlmeVo.Enums.PositivePayOutputTypes() = System.Enum.GetValues(GetType(AlmeVo.Enums.PositivePayOutputTypes))
     Dim posPays As New List(Of Object)
-    For Each r In positivePayOutputTypes
+    For Each r In positivePayOutputTypes.Distinct()
         Dim name As String
         Select Case r
             Case AlmeVo.Enums.PositivePayOutputTypes.NONE

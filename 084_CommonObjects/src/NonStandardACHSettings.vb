@@ -32,7 +32,7 @@ Public Class NonStandardACHSettings
         R1ModifierOverride = R1FileModifier
         R1ImmediateDestinationNameOverride = R1ImmedDestName
         R1ImmediateOriginNameOverride = R1ImmedOrigName
-        R5CompanyNameAsReference = 6
+        R5CompanyNameAsReference = R1RefCode ' the bank's pre-note takes the reference code the ACH settings form saves
     End Enum
 
 

@@ -70,7 +70,7 @@ Public Class MainWindowTests
                         Assert.True(f.Visible)
                         Dim cmb = CType(f.Controls.Find("cmbPositivePayOutput", True).Single(), ControlsLib.BMComboBox)
                         Dim names As String() = cmb.Items.Cast(Of SharedObjects.ComboObj).Select(Function(o) o.Text).ToArray()
-                        Assert.Equal([Enum].GetValues(GetType(AlmeVo.Enums.PositivePayOutputTypes)).Length, names.Length)
+                        Assert.Equal([Enum].GetValues(GetType(AlmeVo.Enums.PositivePayOutputTypes)).Cast(Of Object)().Distinct().Count(), names.Length)
                         Assert.Equal("NONE", names(0))
                         Assert.Equal(names.Skip(1).OrderBy(Function(n) n).ToArray(), names.Skip(1).ToArray())
                         Assert.Contains("Caliber Default", names)
