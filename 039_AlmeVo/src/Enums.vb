@@ -3384,7 +3384,7 @@ Public Class Enums
         CommunityAssociationBank = CABBank1 ' CAB: the lockbox and scan line lists show CABBank as "Community Association Bank"
         FirstCitizens = 16
         SmartStreet = 17
-        ' Names the BelteLin (070) files use: the file layouts of Association Capital Bank and Community Association Bank (CAB).
+        ' Names the BelteLin (070) files use; ACB and CABFixedLen build the layouts of Association Capital Bank and Community Association Bank (CAB).
         ACB = AssociationCapitalBank
         ACHCommaDelimited = 19
         CABFixedLen = CABBank1
