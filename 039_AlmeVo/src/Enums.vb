@@ -2273,13 +2273,13 @@ Public Class Enums
         ePayment
         Coupon
         ' Names the 005 (Caliber) files use.
-        CheckImageFrontPayment = 3
+        CheckImageFrontPayment = Check
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
         ARCheck = Check
         CheckImage = CheckImageFrontPayment
-        Remittance = 4
+        Remittance = Coupon
         ' Names the 005 (Caliber) files use.
-        Item = 5
+        Item = Check
         ' The check front the lockbox process keeps (005 forms).
         CheckFrontLockboxProcessDocument = Check
     End Enum
@@ -2340,10 +2340,11 @@ Public Class Enums
         ' Names the BelteLin (070) files use.
         Bankmobile = 3
         Board = 4
-        CaliberServiceAPI = 5
-        ConnectLive = 6
+        ' The case that writes the ConnectLive documents (the only LockboxDocumentTransaction lists).
+        CaliberServiceAPI = ELMENIAConnectLive
+        ConnectLive = ELMENIAConnectLive
         EFDirect = 7
-        ELMENIA = 8
+        ELMENIA = ELMENIAConnectLive
         JHA = 9
         ManualEntry = 10
         MiscEDI = 11
@@ -2355,7 +2356,7 @@ Public Class Enums
         Jenark = 15
         None = 16
         ' Names the 005 (Caliber) files use.
-        Alliance = 17
+        Alliance = ELMENIAConnectLive
     End Enum
 
     ''' <summary>
