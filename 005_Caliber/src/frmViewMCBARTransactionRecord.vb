@@ -80,7 +80,7 @@ Public Class frmViewMCBARTransactionRecord
         ' art must not be Nothing, because its TransactionType is read here. Interest transactions
         ' keep only the corporate GL tab, and all other types also get the client GL and line item
         ' tabs.
-        If art.TransactionType <> Enums.MCBTransactionType.AR_Interest Then
+        If art.TransactionType <> Enums.MCBTransactionType.NonBillable Then
             If Me.InvokeRequired Then
                 ' LoadForm may be called from a worker thread, but tab pages must be changed on
                 ' the UI thread.
@@ -168,7 +168,7 @@ Public Class frmViewMCBARTransactionRecord
         Try
             If Not mCurTrans.IsReversed Then
                 If mCurTrans.TransactionType = Enums.MCBTransactionType.Payment OrElse
-                (mCurTrans.TransactionType = Enums.MCBTransactionType.AR_Fee AndAlso DirectCast(mCurTrans, MCBTransactions.McbArNonBillableTransaction).PostingCodeType = Globals.iFinanceChargePostingCodeType) Then
+                (mCurTrans.TransactionType = Enums.MCBTransactionType.NonBillable AndAlso DirectCast(mCurTrans, MCBTransactions.McbArNonBillableTransaction).PostingCodeType = Globals.iFinanceChargePostingCodeType) Then
                     SetTextBoxText_THREADSAFE(txtOpenAmount, CDbl(mCurTrans.FormattedAmount).ToString("C2") - mAmountApplied)
                 End If
             End If
@@ -331,7 +331,7 @@ Public Class frmViewMCBARTransactionRecord
 
     Private Sub LoadClientGLEntries()
 
-        If mCurTrans.TransactionType <> Enums.MCBTransactionType.AR_Interest Then
+        If mCurTrans.TransactionType <> Enums.MCBTransactionType.NonBillable Then
             dgClientGeneralLedgerEntries.ClearDG()
 
             Dim rst As DataSet = New DataSet
@@ -391,7 +391,7 @@ Public Class frmViewMCBARTransactionRecord
         Dim str As String
         Dim dataSet As DataSet = New DataSet
 
-        If mCurTrans.TransactionType <> Enums.MCBTransactionType.AR_Interest Then
+        If mCurTrans.TransactionType <> Enums.MCBTransactionType.NonBillable Then
             str = "EXEC [MCB_LoadGLEntriesByInvoice] " & xNullFunctions.iNull(mCurTrans.RefundInvoiceID, , True)
         Else
             ' Interest transactions load entries from the GL transaction of the first
@@ -424,7 +424,7 @@ Public Class frmViewMCBARTransactionRecord
     End Sub
 
     Private Sub LoadLineItems()
-        If mCurTrans.TransactionType <> Enums.MCBTransactionType.AR_Interest Then
+        If mCurTrans.TransactionType <> Enums.MCBTransactionType.NonBillable Then
 
             Dim rst As DataSet = New DataSet
             Dim str As String = ""

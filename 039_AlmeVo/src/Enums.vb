@@ -211,20 +211,21 @@ Public Class Enums
         RecordACorrection = Correction
         RecordARefund = Refund
         RecordAReversal = Reversal
-        FullReversal = 11
-        PartialReversal = 12
-        FieldCorrection = 13
-        CheckTracerOrStopPayment = 14
-        Other = 15
+        ' The ledgers' request menus raise these members (a check tracer or stop payment is of a refund check).
+        FullReversal = Reversal
+        PartialReversal = Reversal
+        FieldCorrection = Correction
+        CheckTracerOrStopPayment = Refund
+        Other = NewEntry
         ' Names the 005 (Caliber) files use.
-        Correct = 16
-        Dishonored_Return = 17
-        Dispute_Request = 18
-        Entry = 19
-        Modifiication_Request = 20
-        Return_Receipt_Request = 21
-        Reversal_Request = 22
-        Reverse = 23
+        Correct = Correction
+        Dishonored_Return = Refund
+        Dispute_Request = Review
+        Entry = NewEntry
+        Modifiication_Request = Correction
+        Return_Receipt_Request = NewEntry
+        Reversal_Request = Reversal
+        Reverse = Reversal
     End Enum
 
     Public Enum AddressTypes
@@ -1163,7 +1164,7 @@ Public Class Enums
     ''' that should be followed during closing.</remarks>
     ''' <summary>The kinds of posting batch GetNextBatchID opens (015 voids and reissues payments under InvoicePayments).</summary>
     Public Enum BatchTypes
-        InvoicePayments = 0
+        InvoicePayments = 3 ' the stored batch type "Invoice Payments", which 005 passes as 3 for the same batches
         ' Names the BelteLin (070) files use.
         SystemAutoFine = 1
     End Enum
@@ -4697,10 +4698,10 @@ Public Class Enums
     Public Enum TaxFormOutputTypes
         Form1099 = 0
         Form1096 = 1
-        ' The 1099 output choices of the main window (005 frmMain).
+        ' The output choices of the main window (005 frmMain): its 1096's pass Standard, its 1099's OneClientOnePeriod.
         None = -1
-        Standard = 2
-        OneClientOnePeriod = 3
+        Standard = Form1096
+        OneClientOnePeriod = Form1099
     End Enum
 
     Public Enum TemplateRecipientTypes
