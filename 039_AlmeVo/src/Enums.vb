@@ -255,50 +255,52 @@ Public Class Enums
         WebsterBank = 7
         BankUnited = 8
         Heritage = 9
-        ' Names the Common_Objects files use that no member above stands for.
-        AnchorageAPI = 10
-        BankVoyant = 11
-        BankedTransactions = 12
+        ' The added names below that mean a bank above are joined to it, as frmBankManagement stores it: 1 Columbia
+        ' Bank (DataVault), 2 Western Alliance (ELMENIA, ConnectLive), 3 MutualPay (MOO), 4 SmartStreet, 5 a partner.
+        ' Names the Common_Objects files use.
+        AnchorageAPI = Alliance
+        BankVoyant = CAB_MOH_MutualPay
+        BankedTransactions = AdvancedBankingIntegrationPartner
         IberiabankAPI = 13
         Integrated = 14
-        MOO = 15
-        pentegra = 16
-        ' Names the AP payment forms (015) use that no member above stands for.
+        MOO = CAB_MOH_MutualPay
+        pentegra = QUAVENO
+        ' Names the AP payment forms (015) use.
         AllianceAPI = Alliance
         CAB = CAB_MOH_MutualPay
         ' Names the invoice entry part (024) uses: those that name a member above are joined to it.
         Bank_Mutual_Service_Pay = CAB_MOH_MutualPay
-        DalviTec = 17
+        DalviTec = CAB_MOH_MutualPay
         ' Names the 005 (Caliber) files use.
         AllianceBank = Alliance
-        AmericanAgCreditBank = 19
-        ColumbiaBank = 20
+        AmericanAgCreditBank = Alliance
+        ColumbiaBank = QUAVENO
         FNBO = 21
         MutualPay = CAB_MOH_MutualPay
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
         Alliance_Association_Bank = Alliance
         Columbia_Bank = ColumbiaBank
         ' Names the 005 (Caliber) files use.
-        AllianceAssociationBank = 22
-        AmericanBankersAssociation = 23
+        AllianceAssociationBank = Alliance
+        AmericanBankersAssociation = Alliance
         CENTRASTATE = 24
         CitiBank = 25
-        PinPoint = 26
-        Truist = 27
+        PinPoint = QUAVENO
+        Truist = TruistBank
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
-        ConnectLive = 28
-        DataVault = 29
-        ELMENIAIntegration = 30
-        TALBEROIntegration = 31
-        UnivestIntegration = 32
+        ConnectLive = Alliance
+        DataVault = QUAVENO
+        ELMENIAIntegration = Alliance
+        TALBEROIntegration = QUAVENO
+        UnivestIntegration = UnionBank
         ' The names the 005 forms (g4's) give these banks.
         AllianceOne = Alliance
         BankIntegration = AdvancedBankingIntegrationPartner
         QUAVENO_Wheelhouse = QUAVENO
-        BayBanks = 33
+        BayBanks = Alliance
         ' Names the 005 (Caliber) files use.
-        CITBank = 34
-        FNB = 35
+        CITBank = CAB_MOH_MutualPay
+        FNB = Alliance
         TALBERO = TALBEROIntegration
         USAA = 36
     End Enum
@@ -313,7 +315,7 @@ Public Class Enums
         BaseUrl = Url
         ClientID = AIMOOClientID
         ClientSecret = AIMOOClientSecret
-        EnableVendorPayPaymentMethod = 5
+        EnableVendorPayPaymentMethod = AIMOOPaymentType
     End Enum
 
     Public Enum AlertEventTypes

@@ -130,8 +130,8 @@ Partial Public Class CommonFunctions
     ''' company ID for one bank, using the shared DT connection.
     ''' </summary>
     Public Shared Function GetMOOInfo(BankID As Integer, ByRef Url As String, ByRef ClientID As String, ByRef ClientSecret As String, ByRef MgmtCoID As String, ByRef erMsg As String)
-        ' The group name is the bank ID followed by the enum member name. For example, BankID
-        ' 12 gives "12MOO", which is passed as VarChar(50).
+        ' The group name is the bank ID followed by the enum member name, as Bank.Save writes it
+        ' for a MutualPay bank; it is passed as VarChar(50).
         Dim Credvalues As String = BankID.ToString & AdvancedIntegrationBanks.MOO.ToString
         Dim p As OleDb.OleDbParameter() = New ArrayList(
                 New OleDb.OleDbParameter() {

@@ -758,8 +758,8 @@ BEGIN
   END IF;
 END $$;
 
--- Bank: "savebulksetting" (@NewID out) adds or changes a row of BulkSettings.
-CREATE OR REPLACE FUNCTION savebulksetting(p_bulksettingid integer, p_groupname varchar, p_settingname varchar, p_settingvalue varchar, p_isdeleted boolean, p_userid integer, OUT NewID integer)
+-- Bank: "savebulksetting" (@NewID in and out) adds or changes a row of BulkSettings.
+CREATE OR REPLACE FUNCTION savebulksetting(p_bulksettingid integer, p_groupname varchar, p_settingname varchar, p_settingvalue varchar, p_isdeleted boolean, p_userid integer, INOUT NewID integer)
 LANGUAGE plpgsql AS $$
 BEGIN
   IF coalesce(p_bulksettingid, 0) > 0 THEN
