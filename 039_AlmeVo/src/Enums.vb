@@ -5204,7 +5204,7 @@ Public Class Enums
         money = [Decimal]
         Currency = [Decimal]
         strings = [String]
-        None = 4
+        None = [Integer] ' the ID and day-count parameters frmCreateAlert stores
         UserSetting = 5
     End Enum
 

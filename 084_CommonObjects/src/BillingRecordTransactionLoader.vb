@@ -286,7 +286,7 @@ Public Class BillingRecordTransactionLoader
                         tempStartDate = br.NextPostingDate.AddMonths(-1)
                     Case AlmeVo.Enums.Frequencies.Quarterly
                         tempStartDate = br.NextPostingDate.AddMonths(-3)
-                    Case AlmeVo.Enums.Frequencies.Triannualy
+                    Case AlmeVo.Enums.Frequencies.SemiAnnually
                         tempStartDate = br.NextPostingDate.AddMonths(-6)
                     End Select
                     tempStartDate = New DateTime(tempStartDate.Year, tempStartDate.Month, tempStartDate.Day, 0, 0, 0)
