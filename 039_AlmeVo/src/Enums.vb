@@ -4395,8 +4395,9 @@ Public Class Enums
         ChargebackBankId
         AutoBankInt_Chargebacks_Process
         ' Names the Common_Objects files use that no member above stands for.
-        ABIPPRequireValidForAutoRec
-        Document
+        ' The prior-account validation setting the bank integration form (084) keeps on the Data Vault validation task.
+        ABIPPRequireValidForAutoRec = ValidationIncludePrior1
+        Document = 104
         EmailNoteUponProcessing
         qbFTPHost
         qbFTPPassword
@@ -4460,9 +4461,10 @@ Public Class Enums
         PostingDescription = AutoBankInt_Lockbox_CustomDefinitionText
         SpecifyPostingDate = AutoBankInt_Lockbox_UseTodayAsPostingDate
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
-        BankLink_ELMENIA = 164
-        BankLink_ELMENIA_signon_password = 165
-        BankLink_ELMENIA_signon_user = 166
+        ' frmELMENIASettings: the bank and ConnectLive sign-on of an automated banking integration task.
+        BankLink_ELMENIA = AutoBankInt_Bank
+        BankLink_ELMENIA_signon_password = AutoBankInt_ConnectLive_Password
+        BankLink_ELMENIA_signon_user = AutoBankInt_ConnectLive_Username
         ' Names the scheduler settings forms (084) use.
         BankToProcess = ACHBankID
         IncludeAllCharges = ACHAllCharges
@@ -4689,7 +4691,7 @@ Public Class Enums
         LockboxEmail = GenerateValidationFiles
         PositivePayDownload = GeneratePositivePayOutput
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
-        AccountReconciliation = 32
+        AccountReconciliation = AutomatedBankingIntegration
         ' Names the scheduler settings forms (084) use.
         ACH_Batch = GenerateACHFiles
         AppOfPayments = AutoApplicationOfPayments
