@@ -1088,16 +1088,16 @@ Public Class Enums
         ' The company billing module the main window (005 frmMain) opens.
         MCB = CompanyManagement
         ' Names the 005 (Caliber) files use.
-        APartments = 10
+        APartments = Rental ' frmArchitectural's IsRentalClient
         CRM = 11
         ModuleRental = Rental
         Rentals = Rental
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
         ClientMgmt = CompanyManagement
         MultiUnitHome = 12
-        Residential = 13
+        Residential = Rental ' ucAdmin's IsRental; the toolbox menu's "Tenant Accounts", as frmMain's ResidentialProperty
         ' Names the 005 (Caliber) files use.
-        ARModule = 14
+        ARModule = Rental ' frmReports passes it as the AR aging and lease expiration reports' rental flag
         PropertyManagement = Rental
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         AP = 16
@@ -1119,7 +1119,7 @@ Public Class Enums
         Rents = Rental
         ARMS = 21
         ' Names the 005 (Caliber) files use.
-        IntegrateAccounting = 22
+        IntegrateAccounting = CorporateAcct ' what the corporate client's accounting settings (frmChangeCorpClientAccountingInfo) store
         ModuleMortgageQM = 23
     End Enum
 
@@ -1708,8 +1708,8 @@ Public Class Enums
         ''' </summary>
         [Long]
         [Short]
-        ' The sign-in sheet (089) dates by a chosen date.
-        DateSelected
+        ' The sign-in sheet (089) prints the long form of the date by this name; its options store Long.
+        DateSelected = [Long]
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
         Today = 3
     End Enum
