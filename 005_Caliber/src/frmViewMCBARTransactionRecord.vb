@@ -77,9 +77,9 @@ Public Class frmViewMCBARTransactionRecord
 
     Public Function LoadForm(ByRef art As MCBTransactions.IMcbTransaction) As Boolean
 
-        ' art must not be Nothing, because its TransactionType is read here. Interest transactions
-        ' keep only the corporate GL tab, and all other types also get the client GL and line item
-        ' tabs.
+        ' art must not be Nothing, because its TransactionType is read here. Non-billable (fee and
+        ' interest) transactions keep only the corporate GL tab, and all other types also get the
+        ' client GL and line item tabs.
         If art.TransactionType <> Enums.MCBTransactionType.NonBillable Then
             If Me.InvokeRequired Then
                 ' LoadForm may be called from a worker thread, but tab pages must be changed on
@@ -394,7 +394,7 @@ Public Class frmViewMCBARTransactionRecord
         If mCurTrans.TransactionType <> Enums.MCBTransactionType.NonBillable Then
             str = "EXEC [MCB_LoadGLEntriesByInvoice] " & xNullFunctions.iNull(mCurTrans.RefundInvoiceID, , True)
         Else
-            ' Interest transactions load entries from the GL transaction of the first
+            ' Non-billable transactions load entries from the GL transaction of the first
             ' ARTransaction, so that list must not be empty. The exception from an empty list is
             ' caught by the caller, and the grid stays empty.
             str = "EXEC [LoadGLEntries] " & xNullFunctions.iNull(mCurTrans.ARTransactions.FirstOrDefault().GLTransactionID, , True)

@@ -1801,7 +1801,7 @@ Public Class Enums
     Public Enum DelinquencyAmountCalculationTypes
         OpenDelinquentAmount = 0
         TotalOpenAmount = 1
-        ' Names the Common_Objects files use that no member above stands for.
+        ' Names the Common_Objects files use.
         Fixed = OpenDelinquentAmount
         ' Names the 005 (Caliber) files use.
         TotalAmount = TotalOpenAmount
@@ -2057,7 +2057,7 @@ Public Class Enums
     Public Enum ExceptionTypes
         [Delinquency]
         [Billing]
-        ' Names the Common_Objects files use that no member above stands for.
+        ' Names the Common_Objects files use.
         Suspend = [Billing]
         [nothing] = [Delinquency]
         ' Names the report files (089) use.
@@ -2513,7 +2513,7 @@ Public Class Enums
         CommonArea
         Asset
         SubGroup
-        ' Names the Common_Objects files use that no member above stands for.
+        ' Names the Common_Objects files use.
         Building = CommonArea
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         Assets = Asset
