@@ -67,16 +67,23 @@ namespace BinaryClient.Tests
 
         private static int StartServer()
         {
-            var rsa = new RSACryptoServiceProvider(2048);
-            var b = new Mono.Security.X509.X509CertificateBuilder(3)
+            X509Certificate2 cert;
+            // Now and then Mono's TLS reads no private key back from the PKCS#12 written here (the server's
+            // handshake then fails); a new key is made until it does.
+            do
             {
-                SerialNumber = new byte[] { 1, 2, 3 }, IssuerName = "CN=localhost", SubjectName = "CN=localhost",
-                NotBefore = DateTime.Now.AddDays(-1), NotAfter = DateTime.Now.AddDays(1), SubjectPublicKey = rsa, Hash = "SHA256"
-            };
-            var p12 = new Mono.Security.X509.PKCS12 { Password = "t" };
-            p12.AddCertificate(new Mono.Security.X509.X509Certificate(b.Sign(rsa)));
-            p12.AddPkcs8ShroudedKeyBag(rsa);
-            var cert = new X509Certificate2(p12.GetBytes(), "t");
+                var rsa = new RSACryptoServiceProvider(2048);
+                var b = new Mono.Security.X509.X509CertificateBuilder(3)
+                {
+                    SerialNumber = new byte[] { 1, 2, 3 }, IssuerName = "CN=localhost", SubjectName = "CN=localhost",
+                    NotBefore = DateTime.Now.AddDays(-1), NotAfter = DateTime.Now.AddDays(1), SubjectPublicKey = rsa, Hash = "SHA256"
+                };
+                var p12 = new Mono.Security.X509.PKCS12 { Password = "t" };
+                p12.AddCertificate(new Mono.Security.X509.X509Certificate(b.Sign(rsa)));
+                p12.AddPkcs8ShroudedKeyBag(rsa);
+                cert = new X509Certificate2(p12.GetBytes(), "t");
+            }
+            while (!cert.HasPrivateKey);
             string thumb = cert.Thumbprint;
             ServicePointManager.ServerCertificateValidationCallback = (s, c, ch, e) => c != null && new X509Certificate2(c).Thumbprint == thumb;
             var listener = new TcpListener(IPAddress.Loopback, 0);
