@@ -22,12 +22,6 @@ Public Class Issue45PayablesTests
         Caliber.Globals.gCore.LoadStubs()
     End Sub
 
-    ' Pumps the window's messages until the condition holds (at most 30 s): the forms load on BackgroundWorkers.
-    Private Shared Sub WaitFor(condition As Func(Of Boolean))
-        Dim giveUp = Date.Now.AddSeconds(30)
-        Do Until condition() OrElse Date.Now > giveUp : Application.DoEvents() : Threading.Thread.Sleep(20) : Loop
-    End Sub
-
     ' A dialog the job opens is answered as a user does: the date and workflow pickers with their defaults, each message with OK.
     Private Shared Sub Answer()
         For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToArray()

@@ -140,9 +140,4 @@ Public Class Issue46SweepB2Tests
                 End Sub)
         Assert.Contains("Mutual Pay", methods)
     End Sub
-
-    Private Shared Sub WaitFor(condition As Func(Of Boolean))
-        Dim giveUp = Date.Now.AddSeconds(30)
-        Do Until condition() OrElse Date.Now > giveUp : Application.DoEvents() : Threading.Thread.Sleep(20) : Loop
-    End Sub
 End Class

@@ -140,9 +140,4 @@ Public Class Issue46SweepNTests
                 End Sub)
         Assert.Equal({"Vendor asked for net 30"}, notes)
     End Sub
-
-    Private Shared Sub WaitFor(condition As Func(Of Boolean))
-        Dim giveUp = Date.Now.AddSeconds(30)
-        Do Until condition() OrElse Date.Now > giveUp : Application.DoEvents() : Threading.Thread.Sleep(20) : Loop
-    End Sub
 End Class

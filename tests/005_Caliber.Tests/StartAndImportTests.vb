@@ -61,6 +61,12 @@ Public Module Sta
         Dim giveUp = Date.Now.AddSeconds(30)
         Do While busy() AndAlso Date.Now < giveUp : Application.DoEvents() : Loop
     End Sub
+
+    ' Pumps this thread's messages until condition holds (at most 30 s), as forms that load on BackgroundWorkers need.
+    Public Sub WaitFor(condition As Func(Of Boolean))
+        Dim giveUp = Date.Now.AddSeconds(30)
+        Do Until condition() OrElse Date.Now > giveUp : Application.DoEvents() : Threading.Thread.Sleep(20) : Loop
+    End Sub
 End Module
 
 ' The program's start as My.Application runs it: the splash screen, then the main window.
