@@ -1,0 +1,144 @@
+Imports System.ComponentModel
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+' Issue 46's sweep of the added lockbox enum names (document types, lockbox sources): a ledger's
+' check and coupon items of a payment whose bank works through ConnectLive (Alliance), through the
+' program's own forms on the sample book.
+Public Class ConnectLiveImageTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Caliber.Globals.DT = mDB.Data
+        Common_Objects.Globals.DT = mDB.Data
+        Reports.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(0, AlmeVo.Enums.UserTypes.Employee, "manager", "Welcome1")
+        Dim er As String = ""
+        Assert.True(mDB.Data.Login(er), er)
+        Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
+        Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+        Caliber.Globals.gDepositSettings = New Common_Objects.DepositSettings()
+        ' Both associations keep their operating cash at bank 1, here a ConnectLive (Alliance) bank.
+        Assert.True(mDB.Data.ExecuteSQL("UPDATE Banks SET UseAdvancedIntegration = 2 WHERE BankID = 1", er), er)
+    End Sub
+
+    Private Shared Function Member(o As Object, name As String) As Object
+        Dim t As Type = o.GetType()
+        Do Until t Is Nothing
+            Dim f = t.GetField(name, Any Or BindingFlags.DeclaredOnly)
+            If f IsNot Nothing Then Return f.GetValue(o)
+            Dim p = t.GetProperty(name, Any Or BindingFlags.DeclaredOnly)
+            If p IsNot Nothing Then Return p.GetValue(o)
+            t = t.BaseType
+        Loop
+        Return Nothing
+    End Function
+
+    Private Shared Sub SetMember(o As Object, name As String, value As Object)
+        o.GetType().GetField(name, Any).SetValue(o, value)
+    End Sub
+
+    Private Shared Sub Invoke(o As Object, name As String, ParamArray args As Object())
+        o.GetType().GetMethod(name, Any).Invoke(o, args)
+    End Sub
+
+    ' The payment (ledger entry GLTransactionID gl) with a lockbox document of the given type.
+    Private Function PaymentWithDocument(gl As Integer, docType As Integer) As Integer
+        Dim er As String = ""
+        Dim id = CInt(mDB.Read("SELECT ARTransactionID FROM ARTransactions WHERE GLTransactionID = ?", gl).Rows(0)(0))
+        Assert.True(mDB.Data.ExecuteSQL($"INSERT INTO LinkARTransactionToLockboxDocument (ARTransactionID, DocumentID, DocType) VALUES ({id}, 501, {docType})", er), er)
+        Return id
+    End Function
+
+    ' Right-click on the ledger's row of the payment, as the grid selects it.
+    Private Shared Sub RightClick(ledger As Form, id As Integer)
+        Dim i = CType(Member(ledger, "ARTCollection"), ArrayList).Cast(Of Common_Objects.ARTransaction)().ToList().FindIndex(Function(t) t.ID = id)
+        Dim gv = CType(Member(ledger, "gvmain"), DevExpress.XtraGrid.Views.Grid.GridView)
+        gv.ClearSelection()
+        gv.SelectRow(i)
+        Invoke(ledger, "ContextMenuStrip1_Opening", Nothing, New CancelEventArgs())
+    End Sub
+
+    ' Willow Creek HOA, WCH-0002's ledger: its $100.00 payment with a coupon in the lockbox offers View
+    ' Coupon (LockboxDocumentTypes.Remittance, now Coupon), and View Coupon loads it from ConnectLive
+    ' (LockboxSources.ELMENIA, now ELMENIAConnectLive, the value GetAutoLockboxSource gives).
+    <Fact>
+    Public Sub AccountLedger_PaymentWithCoupon_ViewCouponLoadsFromConnectLive()
+        Dim id = PaymentWithDocument(1005, 2)
+        Caliber.Globals.gCore.LoadStubs()
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmTransactionAccount()
+                        SetMember(f, "mCurUnitAccount", New Common_Objects.UnitAccount() With {.ID = 2})
+                        SetMember(f, "mCurUnitTransactionAccount", New Common_Objects.TransactionAccount() With {.TAcctID = 1})
+                        SetMember(f, "bIsNormal", True)
+                        Invoke(f, "LoadThisTransactionAccount")
+                        RightClick(f, id)
+                        Assert.True(CType(Member(f, "ViewCouponToolStripMenuItem"), ToolStripMenuItem).Available)
+                        Invoke(f, "ViewCouponToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+                        Dim status = Member(f, "fStatus")
+                        Assert.NotNull(status)
+                        Assert.StartsWith("Loading coupon from ConnectLive!", CType(Member(status, "lblMessage"), Control).Text)
+                    End Using
+                End Sub)
+    End Sub
+
+    ' Harbor View Rentals, HVR-0101's owner ledger: its $200.00 payment with a check image in the
+    ' lockbox offers View Check (LockboxDocumentTypes.Item, now Check), and View Coupon loads from
+    ' ConnectLive (LockboxSources.Alliance, now ELMENIAConnectLive); the payment's record shows View
+    ' Check too (CheckImage, from CheckImageFrontPayment, now Check).
+    <Fact>
+    Public Sub RentalLedger_PaymentWithCheck_ViewCheck_AndViewCouponFromConnectLive()
+        Dim id = PaymentWithDocument(1009, 0)
+        Dim check As Boolean = False, record As Boolean = False, status As String = "", started As Boolean = False
+        Sta.Run(Sub()
+                    Caliber.Globals.fMain = New Caliber.frmMain()
+                    Caliber.Globals.gCore.LoadStubs()
+                    Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(Caliber.Globals.gCore.Clients.Cast(Of Common_Objects.Client)().First(Function(c) c.ClientID = 2))
+                    Caliber.Globals.gCore.CurrentUnitAccount = Common_Objects.CommonFunctions.LoadUnitAccount(4)
+                    Using host As New Form(), summary As New Caliber.frmUnitAccountTransactionAccounts(), ticker As New Timer With {.Interval = 300, .Enabled = True}
+                        AddHandler ticker.Tick, Sub()
+                                                    Dim d = Application.OpenForms.OfType(Of Caliber.frmRentalUnitTransactionAccount)().FirstOrDefault(Function(f) f.Visible)
+                                                    If d Is Nothing OrElse started OrElse CType(Member(d, "lblTodaysBal"), Control).Text.Contains("9,999.99") Then Return
+                                                    started = True
+                                                    RightClick(d, id)
+                                                    check = CType(Member(d, "ViewCheckToolStripMenuItem"), ToolStripMenuItem).Available
+                                                    Invoke(d, "ViewCouponToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+                                                    Dim st = Member(d, "fStatus")
+                                                    If st IsNot Nothing Then status = CType(Member(st, "lblMessage"), Control).Text
+                                                    Using v As New Caliber.frmViewARTransactionRecord(800, Drawing.Point.Empty)
+                                                        v.LoadForm(CType(Member(d, "ARTCollection"), ArrayList).Cast(Of Common_Objects.ARTransaction)().First(Function(t) t.ID = id))
+                                                        v.Show()
+                                                        record = CType(Member(v, "btnViewCheck"), Control).Visible
+                                                    End Using
+                                                    d.Close()
+                                                End Sub
+                        host.Controls.Add(summary)
+                        host.Show()
+                        summary.SelectUnitAccount()
+                        Dim grid = CType(Member(summary, "dgMain"), ControlsLib.DJDataGridView)
+                        grid.SelectRow(grid.AllRows(0))
+                        summary.GetType().GetMethod("dgMain_CellDoubleClick", Any).Invoke(summary, {Nothing, Nothing})
+                    End Using
+                End Sub)
+        Assert.True(check)
+        Assert.StartsWith("Loading coupon from ConnectLive!", status)
+        Assert.True(record)
+    End Sub
+
+    ' A ConnectLive lockbox batch posted (AutomatedBankingIntegration, ConnectLive): its check
+    ' documents are written to the lockbox documents (the CaliberServiceAPI case, now
+    ' ELMENIAConnectLive).
+    <Fact>
+    Public Sub ConnectLiveBatch_WritesItsCheckDocuments()
+        Dim docs As New List(Of ZalnoTia.LockboxDocumentTransaction) From {
+            New ZalnoTia.LockboxDocumentTransaction() With {.DocumentID = 7301, .DocumentType = "Check", .TransactionBatch = "CL0415"}}
+        Dim abi As New BelteLin.AutomatedBankingIntegration(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, "")
+        Invoke(abi, "WriteToLockboxDocumentsTable", AlmeVo.Enums.LockboxSources.ConnectLive, New DataTable(), docs, mDB.Data)
+        Assert.Equal("CL0415", CStr(mDB.Read("SELECT BatchID FROM LockboxDocuments WHERE CheckID = 7301").Rows(0)(0)))
+    End Sub
+End Class

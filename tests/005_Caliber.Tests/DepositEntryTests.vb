@@ -1,0 +1,79 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+' Deposit entry (issue 30, point 7) through frmDepositEntry as Accounting > Deposit Entry opens it,
+' behind the edition check, on the sample book (Willow Creek HOA: Ana Silva's account 2, James
+' Carter's account 1; its payment code PMT debits Operating Cash, account 1, and credits Homeowner
+' Receivables, account 3).
+Public Class DepositEntryTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Caliber.Globals.DT = mDB.Data
+        Common_Objects.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+        Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
+        Caliber.Globals.gDepositSettings = New Common_Objects.DepositSettings()
+        Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+        Caliber.Globals.gCore.LoadStubs()
+    End Sub
+
+    Private Shared Function Invoke(o As Object, name As String, ParamArray args As Object()) As Object
+        Return o.GetType().GetMethod(name, Any).Invoke(o, args)
+    End Function
+
+    Private Shared Function Field(Of T)(o As Object, name As String) As T
+        Dim p As PropertyInfo = o.GetType().GetProperty(name, Any)
+        Return CType(If(p IsNot Nothing, p.GetValue(o), o.GetType().GetField(name, Any).GetValue(o)), T)
+    End Function
+
+    ' Two checks (50.00 from Ana Silva, 175.00 from James Carter), each found by the owner search (its
+    ' grid showing the owner's name), entered with the payment code and posted: a payment on each
+    ' home's account and one deposit in the ledger, Operating Cash against Homeowner Receivables.
+    <Fact>
+    Public Sub DepositOfTwoChecks_PostsAPaymentOnEachHomesAccount()
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmDepositEntry(), answering As New Timer With {.Interval = 300, .Enabled = True}
+                        ' The batch description asked for at posting is taken as offered; the
+                        ' report shown after it is closed.
+                        AddHandler answering.Tick, Sub()
+                                                       For Each d As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                                           If d.Visible AndAlso d.Text = "Batch Description" Then d.DialogResult = DialogResult.OK
+                                                           If d.Visible AndAlso d.GetType().Name = "frmSuperReportViewer" Then d.Close()
+                                                       Next
+                                                   End Sub
+                        f.Show()
+                        ' Its first activation loads the owners (no window manager raises Activated under Xvfb).
+                        Invoke(f, "frmDepositEntry_Activated", f, EventArgs.Empty)
+                        Dim uSO As Caliber.ucSearchOwner = Field(Of Caliber.ucSearchOwner)(f, "uSO")
+                        For Each check In {Tuple.Create("Silva", "1001", "50.00"), Tuple.Create("Carter", "2002", "175.00")}
+                            Field(Of Control)(uSO, "txtLastName").Text = check.Item1
+                            Dim gv = Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(uSO, "gvMain")
+                            Assert.Equal(1, gv.RowCount)
+                            Assert.Contains("DisplayName", gv.VisibleColumns.Cast(Of DevExpress.XtraGrid.Columns.GridColumn)().Select(Function(c) c.FieldName))
+                            gv.FocusedRowHandle = 0
+                            gv.SelectRow(0)
+                            Invoke(uSO, "gvMain_DoubleClick", gv, EventArgs.Empty)
+                            Dim codes = Field(Of ComboBox)(f, "cboPostingCode")
+                            codes.SelectedItem = codes.Items.Cast(Of Object)().Single(Function(c) CStr(c.PostingCode) = "PMT")
+                            Field(Of Control)(f, "txtRefNumber").Text = check.Item2
+                            Field(Of Control)(f, "txtAmount").Text = check.Item3
+                            Invoke(f, "btnEnter_Click", Nothing, EventArgs.Empty)
+                        Next
+                        Invoke(f, "btnPost_Click", Nothing, EventArgs.Empty)
+                    End Using
+                End Sub)
+        Dim ds As New DataSet, er As String = ""
+        Assert.True(mDB.Data.SelectFill("SELECT UnitAccountID, RefNumber, Amount, GLTransactionID FROM ARTransactions WHERE PostingDate = CURRENT_DATE ORDER BY UnitAccountID", "AR", ds, er), er)
+        Dim ar = ds.Tables("AR").Rows.Cast(Of DataRow)()
+        Assert.Equal({"1 2002 -175", "2 1001 -50"}, ar.Select(Function(r) $"{r(0)} {r(1)} {CDec(r(2)):0.##}").ToArray())
+        Dim gl = mDB.Read("SELECT AccountID, Debit, Amount FROM GeneralLedger WHERE TransactionID = ? AND Description LIKE 'Deposit%' ORDER BY AccountID", CInt(ar.First()(3)))
+        Assert.Equal({"1 True 225", "3 False 225"}, gl.Rows.Cast(Of DataRow)().Select(Function(r) $"{r(0)} {r(1)} {CDec(r(2)):0.##}").ToArray())
+    End Sub
+
+End Class

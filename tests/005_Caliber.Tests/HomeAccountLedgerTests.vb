@@ -1,0 +1,51 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+' A homeowner's account (issue 34, point 11): the ledger dialog opened for one of the home's
+' transaction accounts shows that account, behind the edition check.
+Public Class HomeAccountLedgerTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Caliber.Globals.DT = mDB.Data
+        Common_Objects.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(0, AlmeVo.Enums.UserTypes.Employee, "manager", "Welcome1")
+        Dim er As String = ""
+        Assert.True(mDB.Data.Login(er), er)
+        Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+        ' The deposit settings, as the main window loads them after the login.
+        Caliber.Globals.gDepositSettings = New Common_Objects.DepositSettings()
+    End Sub
+
+    ' Accounting Summary, OpenAccount(2) (the search's path): the ledger dialog shows the Fees
+    ' account (TAcctID 2) of home 1's account, not the first listed (Assessments).
+    <Fact>
+    Public Sub OpenAccount_ShowsTheFeesLedgerAskedFor()
+        Sta.Run(Sub()
+                    Caliber.Globals.fMain = New Caliber.frmMain()
+                    Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(New Common_Objects.Client(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1) With {.ClientID = 1})
+                    Caliber.Globals.gCore.CurrentUnitAccount = Common_Objects.CommonFunctions.LoadUnitAccount(1)
+                    Dim shown As Common_Objects.TransactionAccount = Nothing
+                    Using host As New Form(), summary As New Caliber.frmUnitAccountTransactionAccounts(),
+                          closer As New Timer With {.Interval = 500, .Enabled = True}
+                        AddHandler closer.Tick, Sub()
+                                                    Array.ForEach(Application.OpenForms.OfType(Of Common_Objects.frmStatus)().Where(Function(f) f.Visible).ToArray(), Sub(f) f.Close())
+                                                    Dim d = Application.OpenForms.OfType(Of Caliber.frmTransactionAccount)().FirstOrDefault(Function(f) f.Visible)
+                                                    If d Is Nothing Then Return
+                                                    shown = CType(d.GetType().GetField("mCurUnitTransactionAccount", Any).GetValue(d), Common_Objects.TransactionAccount)
+                                                    d.Close()
+                                                End Sub
+                        host.Controls.Add(summary)
+                        host.Show()
+                        summary.SelectUnitAccount()
+                        summary.OpenAccount(2)
+                    End Using
+                    Assert.Equal("Fees", shown?.TAcctName)
+                End Sub)
+    End Sub
+End Class

@@ -1,0 +1,214 @@
+Imports System.Drawing
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+' Payables jobs of issue 45 through the program's own forms and classes, on the local database
+' (db/setup.sh sample), behind the edition check as the other tests of this project.
+Public Class InvoiceEntryAndDisbursingTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+        Caliber.Globals.DT = mDB.Data
+        Common_Objects.Globals.DT = mDB.Data
+        GetType(AP___Invoice_Entry.frmInvoiceEntry).Assembly.GetType("AP___Invoice_Entry.Globals").GetProperty("DT").SetValue(Nothing, mDB.Data)
+        Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
+        Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+        Caliber.Globals.gCore.LoadStubs()
+    End Sub
+
+    ' A dialog the job opens is answered as a user does: the date and workflow pickers with their defaults, each message with OK.
+    Private Shared Sub Answer()
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToArray()
+            Dim ok = f.Controls.Find("btnSave", True).Concat(f.Controls.Find("btnSelect", True)).OfType(Of Button)().FirstOrDefault()
+            If ok Is Nothing Then ok = f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Visible AndAlso (b.Text = "OK" OrElse b.Text = "&OK" OrElse b.Text = "&Yes"))
+            If ok IsNot Nothing Then
+                ok.PerformClick()
+            ElseIf f.AcceptButton IsNot Nothing Then
+                f.AcceptButton.PerformClick()
+            End If
+        Next
+    End Sub
+
+    ' New Invoice Entry (45.1): choosing Willow Creek HOA lists the vendors it may use, with their payment types and terms, and
+    ' its bank accounts by their shown names; choosing a vendor offers Check.
+    <Fact>
+    Public Sub InvoiceEntry_ListsTheClientsVendorsAndBankAccounts()
+        Sta.Run(Sub()
+                    Using f As New AP___Invoice_Entry.frmInvoiceEntry(AP___Invoice_Entry.frmInvoiceEntry.EntryType.Invoice, 0, 0, SharedObjects.Globals.gUsr, False, Nothing)
+                        f.Show()
+                        Dim clients = CType(f.GetType().GetProperty("cboClients", Any).GetValue(f), AP___Invoice_Entry.InvoiceEntryGridLookup)
+                        Dim vendors = CType(f.GetType().GetProperty("cboVendors", Any).GetValue(f), AP___Invoice_Entry.InvoiceEntryGridLookup)
+                        Dim banks = CType(f.GetType().GetProperty("cboBankGLAccounts", Any).GetValue(f), AP___Invoice_Entry.InvoiceEntryComboBox)
+                        WaitFor(Function() clients.Properties.DataSource IsNot Nothing)
+                        clients.EditValue = 1
+                        WaitFor(Function() vendors.Properties.DataSource IsNot Nothing AndAlso banks.Items.Count > 0)
+                        Dim listed = CType(vendors.Properties.DataSource, IEnumerable).Cast(Of APClasses.InvoiceEntry.Vendor)()
+                        Assert.Equal({"Bright Spark Electric|0:0", "Greenway Landscaping|0:0"}, listed.Where(Function(v) v.Id <= 2).Select(Function(v) v.ShortName & "|" & v.PaymentTypesTerms).OrderBy(Function(x) x).ToArray())
+                        Assert.Equal({"1000 - Operating Cash", "1010 - Reserve Cash", "1020 - Money Market"}, banks.Items.Cast(Of Common_Objects.ListItem)().Select(Function(i) i.Text).ToArray())
+                        vendors.EditValue = 1
+                        Dim methods = CType(f.GetType().GetProperty("cboPaymentMethods", Any).GetValue(f), ControlsLib.BMComboBox)
+                        WaitFor(Function() methods.Text <> "")
+                        Assert.Equal("Check", methods.Text)
+                    End Using
+                End Sub)
+    End Sub
+
+    ' Vendor line item codes in New Invoice Entry: a code Willow Creek HOA books for Greenway Landscaping (SaveVendorCodeDetails, as a
+    ' work order's invoice keeps it), typed on a line of the vendor's invoice, fills the line's description, expense account and cost center.
+    <Fact>
+    Public Sub InvoiceEntry_VendorsLineItemCode_FillsTheLine()
+        Dim er As String = ""
+        Dim code = {AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 1, "@VendorID"), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 1, "@ClientID"),
+            AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.VarChar, "MOW", "@Code"), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.VarChar, "Weekly mowing", "@Description"),
+            AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 8, "@ExpenseGLAccountID"), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 1, "@CostCenterID"),
+            AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 1, "@UserID")}
+        Assert.True(mDB.Data.ExecuteSP("[SaveVendorCodeDetails]", code, er), er)
+        Sta.Run(Sub()
+                    Using f As New AP___Invoice_Entry.frmInvoiceEntry(AP___Invoice_Entry.frmInvoiceEntry.EntryType.Invoice, 0, 0, SharedObjects.Globals.gUsr, False, Nothing)
+                        f.Show()
+                        Dim clients = CType(f.GetType().GetProperty("cboClients", Any).GetValue(f), AP___Invoice_Entry.InvoiceEntryGridLookup)
+                        Dim vendors = CType(f.GetType().GetProperty("cboVendors", Any).GetValue(f), AP___Invoice_Entry.InvoiceEntryGridLookup)
+                        Dim methods = CType(f.GetType().GetProperty("cboPaymentMethods", Any).GetValue(f), ControlsLib.BMComboBox)
+                        WaitFor(Function() clients.Properties.DataSource IsNot Nothing)
+                        clients.EditValue = 1
+                        WaitFor(Function() vendors.Properties.DataSource IsNot Nothing)
+                        vendors.EditValue = 1
+                        WaitFor(Function() methods.Text <> "")
+                        Dim view = CType(CType(f.GetType().GetProperty("dgILIS", Any).GetValue(f), ControlsLib.BMDataGridView).MainView, DevExpress.XtraGrid.Views.Grid.GridView)
+                        view.FocusedRowHandle = 0
+                        view.SetRowCellValue(0, view.Columns("Code"), "MOW")
+                        Assert.Equal("Weekly mowing|8|1", view.GetRowCellValue(0, "Description") & "|" & view.GetRowCellValue(0, "Expense GL Account") & "|" & view.GetRowCellValue(0, "Cost Center"))
+                    End Using
+                End Sub)
+    End Sub
+
+    ' Memorized invoices (45.2): an invoice memorized from the entry form is listed by the Memorized Invoices window, and
+    ' Generate Invoices makes a new invoice of it with its lines.
+    <Fact>
+    Public Sub MemorizedInvoice_IsListed_AndGenerateMakesIt()
+        Dim d As CaliberData.Data = mDB.Data
+        Dim inv As New APClasses.Invoice(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.ClientID = 1, .PayeeType = AlmeVo.Enums.ObjectTypes.Vendor, .PayeeID = 2,
+            .InvoiceNumber = "H45-M1", .InvoiceDate = New Date(2026, 3, 2), .DueDate = New Date(2026, 4, 1), .PaymentGLAccountID1 = 1, .Recurring = True}
+        For Each amount In {80D, 45D}
+            inv.LineItems.Add(New APClasses.InvoiceLineItem(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.Description = "Light " & amount, .Amount = amount,
+                .Quantity = 1, .UnitPrice = amount, .ExpenseGLAccountID = 8, .CostCenterID = 1, .PostingDate = inv.InvoiceDate})
+        Next
+        Dim er As String = ""
+        Assert.True(inv.Save(er), er)
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmRecurringInvoices(), answerer As New Timer With {.Interval = 300, .Enabled = True}
+                        AddHandler answerer.Tick, Sub() Answer()
+                        f.Show()
+                        Dim view = CType(f.dgMain.MainView, DevExpress.XtraGrid.Views.Grid.GridView)
+                        WaitFor(Function() view.RowCount > 0)
+                        Assert.Equal(1, view.RowCount)
+                        GetType(Caliber.frmRecurringInvoices).GetMethod("btnGenerateInvoices_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
+                    End Using
+                End Sub)
+        Dim made = mDB.Read("SELECT i.Amount, (SELECT count(*) FROM InvoiceLineItems l WHERE l.InvoiceID = i.InvoiceID) AS Lines FROM Invoices i " &
+                            "WHERE i.PayeeID = 2 AND i.ClientID = 1 AND i.InvoiceID > ?", inv.InvoiceID)
+        Assert.Equal({"125|2"}, made.Rows.Cast(Of DataRow)().Select(Function(r) CDec(r(0)).ToString("0") & "|" & r(1)).ToArray())
+    End Sub
+
+    ' Central disbursing (45.4): the window's pending transfers preview lists the two waiting payments by client with their
+    ' amounts, and the pending payments and processed transfers windows open on what it loaded.
+    <Fact>
+    Public Sub CentralDisbursing_PreviewsThePendingTransfers_AndItsWindowsOpen()
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmCentralDisbursing()
+                        Dim loaded = CType(GetType(Caliber.frmCentralDisbursing).GetField("mDS", Any).GetValue(f), DataSet)
+                        Using preview As New Caliber.frmCDTransferPreview(loaded, 0), payments As New Caliber.frmCDPayments(loaded), posted As New Caliber.frmPostedTransfers(loaded)
+                            Assert.Equal({"Willow Creek HOA|$210.00", "Harbor View Rentals|$95.00"},
+                                         preview.dgTransfers.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(1).Value & "|" & r.Cells(3).Value).ToArray())
+                            posted.Show()
+                        End Using
+                    End Using
+                    ' View Posted Checks: the viewer opens (its load waits on its status dialog) and lists the disbursing checks.
+                    Using viewer As New Caliber.frmCDPaymentViewer()
+                        viewer.Show()
+                        Assert.Equal(mDB.Read("SELECT count(*) FROM Payments WHERE ClientID = -1").Rows(0)(0), CLng(viewer.dgMain.Rows.Count))
+                    End Using
+                End Sub)
+    End Sub
+
+    ' Check images (45.3): check 2001's check drawn for its invoice as the payments window draws those it doesn't print
+    ' (CheckPrinting, silent) stores its check and stub images; Select in the Payment Viewer shows the stored check, not
+    ' "Check Image Missing".
+    <Fact>
+    Public Sub CheckImage_StoredForThePayment_IsShownByThePaymentViewer()
+        Dim shown As Bitmap = Nothing
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmPaymentViewer(), answerer As New Timer With {.Interval = 300, .Enabled = True}
+                        AddHandler answerer.Tick, Sub()
+                                                      For Each v In Application.OpenForms.OfType(Of Caliber.frmPaymentViewerDetails)().Where(Function(x) x.Visible).ToArray()
+                                                          shown = New Bitmap(v.pbCheck.Image) : v.Close()
+                                                      Next
+                                                      Answer()
+                                                  End Sub
+                        f.Show()
+                        f.chkCAll.Checked = True
+                        f.rdAll.Checked = True
+                        f.btnRefresh.PerformClick()
+                        Dim row = f.dgMain.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CType(r.Tag, APClasses.Payment).CheckNumber = "2001")
+                        Dim p = CType(row.Tag, APClasses.Payment), d As CaliberData.Data = mDB.Data, linked As New DataSet, er As String = ""
+                        Assert.True(d.SelectFill("EXEC LoadInvoicesLinkedToPayment " & p.PaymentID, "Inv", linked, er), er)
+                        p.Invoices.Add(New APClasses.Invoice(linked.Tables("Inv").Rows(0), d.ConnectionString, d.URL, d.ConnectionType, 1))
+                        Dim client As New APClasses.ClientAccountCollection(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.ClientID = p.ClientID, .APBasis = p.APBasis}
+                        Dim account As New APClasses.AccountPaymentCollection(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.ClientID = p.ClientID, .AccountID1 = p.PaymentGLAccountID1}
+                        Assert.True(New APClasses.CheckPrinting(False, False, d.ConnectionString, d.URL, d.ConnectionType, 1).PrintCheck(p, account, client, True, "Invoice # BSE-1990", New PrintDialog()))
+                        f.dgMain.ClearSelection()
+                        row.Selected = True
+                        f.btnSelect.PerformClick()
+                    End Using
+                End Sub)
+        Dim stored = mDB.Read("SELECT ImageBLOB FROM PaymentImages i JOIN Payments p ON p.PaymentID = i.PaymentID WHERE p.CheckNumber = ? AND i.ImageType = 0", "2001")
+        Using check As New Bitmap(New IO.MemoryStream(CType(stored.Rows.Cast(Of DataRow)().Single()(0), Byte())))
+            Assert.Equal(check.Size, shown.Size)
+            Assert.Equal(check.GetPixel(check.Width \ 4, check.Height \ 4), shown.GetPixel(check.Width \ 4, check.Height \ 4))
+        End Using
+    End Sub
+
+    ' Remit Funds to Rental Owners (45.5): ticking Harbor View Rentals lists its owners with what each may be remitted; Post, paid from
+    ' Operating Cash, writes the invoice of Owen Reed's $200 to the owner.
+    <Fact>
+    Public Sub RemitFunds_ListsHarborViewsOwners_AndPostsTheInvoiceToOwenReed()
+        Dim listed As String() = Nothing
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmRemitFundsForRentalOwners(), answerer As New Timer With {.Interval = 300, .Enabled = True}
+                        AddHandler answerer.Tick, Sub()
+                                                      For Each a In Application.OpenForms.OfType(Of Caliber.frmSelectPaymentAccount)().Where(Function(x) x.Visible).ToArray()
+                                                          a.cmbPaymentGLs.SelectedItem = a.cmbPaymentGLs.Items.Cast(Of Object)().First(Function(i) i.ToString() = "1000 - Operating Cash")
+                                                          a.btnContinue.PerformClick()
+                                                      Next
+                                                      Answer()
+                                                  End Sub
+                        f.Show()
+                        f.tvClients.GetNodeList().Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().Single(Function(n) CStr(n.GetValue(0)) = "Harbor View Rentals").Checked = True
+                        listed = f.dgMain.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(1).Value & "|" & r.Cells(3).Value)).ToArray()
+                        f.btnPost.PerformClick()
+                    End Using
+                End Sub)
+        Assert.Equal({"Priya Shah|$0.00", "Owen Reed|$200.00"}, listed)
+        Dim written = mDB.Read("SELECT i.Amount, i.PaymentGLAccountID, a.AccountNumber FROM Invoices i JOIN Accounts a ON a.AccountID = i.PaymentGLAccountID " &
+                               "WHERE i.InvoiceNumber = ? AND i.PayeeID = (SELECT c.ContactID FROM Contacts c WHERE c.DisplayName = ?)", "REMIT", "Owen Reed")
+        Assert.Equal({"200|1000"}, written.Rows.Cast(Of DataRow)().Select(Function(r) CDec(r(0)).ToString("0") & "|" & r(2)).ToArray())
+    End Sub
+
+    ' AP workflow (45.6): a stage saved with no name (the AP setup's save) is loaded back with its process, with an empty name.
+    <Fact>
+    Public Sub WorkflowStage_SavedWithNoName_LoadsWithItsProcess()
+        Dim conn As New Caliber.Models.General.UserConnection(mDB.Data.ConnectionString, mDB.Data.URL, CInt(AlmeVo.Enums.ConnectionTypes.DirectOnly), 1, "manager", "pw", "Maria Lopez")
+        Dim newID As Integer = 0, er As String = ""
+        Assert.True(New APFunctions.SaveFunctionsBusiness(conn).SaveProcessStage(New APBusiness.Models.APWorkFlowStage With {.ProcessID = 45, .IsActive = True}, newID, er), er)
+        Dim helper = New APEmptyClasses.Functions.CreateEmptyClass().GetEmptyErrorHelper()
+        Dim stages = New APFunctions.LoadFunctionsBusiness(conn).LoadProcessStagesFromProcessID(45, helper)
+        Assert.False(helper.SomethingWrong, helper.Message)
+        Assert.Equal({newID & "|"}, stages.Select(Function(x) x.StageID & "|" & x.StageName).ToArray())
+    End Sub
+End Class

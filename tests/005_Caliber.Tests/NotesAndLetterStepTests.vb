@@ -1,0 +1,143 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+' Jobs mended by the issue 46 sweep of the note, picture and architectural names the project added
+' with values of their own, each through the program's own form on the sample book.
+Public Class NotesAndLetterStepTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Caliber.Globals.DT = mDB.Data
+        Common_Objects.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(0, AlmeVo.Enums.UserTypes.Employee, "manager", "Welcome1")
+        Dim er As String = ""
+        Assert.True(mDB.Data.Login(er), er)
+        Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
+        Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+    End Sub
+
+    Private Shared Function Member(o As Object, name As String) As Object
+        Dim t As Type = o.GetType()
+        Do Until t Is Nothing
+            Dim f = t.GetField(name, Any Or BindingFlags.DeclaredOnly)
+            If f IsNot Nothing Then Return f.GetValue(o)
+            Dim p = t.GetProperty(name, Any Or BindingFlags.DeclaredOnly)
+            If p IsNot Nothing Then Return p.GetValue(o)
+            t = t.BaseType
+        Loop
+        Return Nothing
+    End Function
+
+    ' The Notes toolbox of an association's dashboard (Willow Creek HOA) lists the notes on the
+    ' association's record (NoteTypes.Toolbox was its own 19, so none came back).
+    <Fact>
+    Public Sub NotesToolbox_ListsTheAssociationsNotes()
+        Dim notes As String() = Nothing
+        Sta.Run(Sub()
+                    Caliber.Globals.fMain = New Caliber.frmMain()
+                    Caliber.Globals.gCore.LoadStubs()
+                    Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(Caliber.Globals.gCore.Clients.Cast(Of Common_Objects.Client)().First(Function(c) c.ClientID = 1))
+                    Using f As New Caliber.frmNotesToolbox()
+                        f.Show()
+                        f.LoadForm()
+                        Dim until As Date = Now.AddSeconds(30)
+                        Do While CType(Member(f, "bwLoad"), System.ComponentModel.BackgroundWorker).IsBusy AndAlso Now < until
+                            Application.DoEvents()
+                        Loop
+                        notes = CType(Member(f, "dgNotes"), ControlsLib.DJDataGridView).AllRows.Select(Function(r) CType(r.Tag, CommonClasses.Note).NoteText).ToArray()
+                    End Using
+                End Sub)
+        Assert.Contains("Board asked for a pool fence quote", notes)
+        Assert.Contains("Quote sent to the board", notes)
+    End Sub
+    Private Function LoadArcItem(id As Integer) As Caliber.ArchitecturalItem
+        Dim er As String = "", ds As New DataSet
+        Dim prm = New OleDb.OleDbParameter() {AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, id, "@ArchitecturalID")}
+        Assert.True(mDB.Data.ExecuteSPFill("[LoadArchitecturalItem]", prm, "AI", ds, er), er)
+        Return New Caliber.ArchitecturalItem(ds.Tables("AI").Rows.Cast(Of DataRow).Single())
+    End Function
+
+    ' Architectural request (Willow Creek HOA, 14 Willow Ln, "Architectural review"): a click on its
+    ' done "Send letter" step, answered Yes, reverses the step: the letter's action is dropped and
+    ' the step is open again when the request is loaded anew (Record_Letter, the reversal's letter
+    ' case, was its own 9, and the stored step types are 0-5).
+    <Fact>
+    Public Sub ReversingASentLetterStep_OpensTheStepAgain()
+        Dim er As String = "", ds As New DataSet
+        Assert.True(mDB.Data.SelectFill("SELECT a.ArchitecturalID, s.StepID, s.StageID FROM ArchitecturalItems a JOIN ArchitecturalStages g ON g.ProcessID = a.ProcessID " &
+                                        "JOIN ArcSteps s ON s.StageID = g.ID WHERE a.UnitID = 2 AND s.StepText = 'Application received'", "S", ds, er), er)
+        Dim r = ds.Tables("S").Rows(0), id = CInt(r("ArchitecturalID")), stepID = CInt(r("StepID"))
+        Dim act As New ArcClasses.ArcStepAction() With {.ArcID = id, .StageID = CInt(r("StageID")), .StepID = stepID, .StepType = AlmeVo.Enums.ArcStepActions.PrintedLetter,
+            .StepText = "Printed 'Architectural Review Letter' for Ana Silva", .ActionDate = Today}
+        Assert.True(act.Save(er, mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1), er)
+        Sta.Run(Sub()
+                    Caliber.Globals.fMain = New Caliber.frmMain()
+                    Caliber.Globals.gCore.LoadStubs()
+                    Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(Caliber.Globals.gCore.Clients.Cast(Of Common_Objects.Client)().First(Function(c) c.ClientID = 1))
+                    Dim item = LoadArcItem(id)
+                    Using f As New Caliber.frmArchitectural(item, item.UnitID, item.UnitAccountID, item.GroupID, item.ClientID), answerer As New Timer With {.Interval = 300, .Enabled = True}
+                        AddHandler answerer.Tick, Sub() Array.ForEach(Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Modal).ToArray(),
+                                                                      Sub(d) d.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes")?.PerformClick())
+                        f.Show()
+                        CType(Member(f, "tabMain"), DevExpress.XtraTab.XtraTabControl).SelectedTabPage = CType(Member(f, "tpCheckListItemsDX"), DevExpress.XtraTab.XtraTabPage)
+                        Dim gv = CType(Member(f, "gvSteps"), DevExpress.XtraGrid.Views.Grid.GridView)
+                        Dim h = Enumerable.Range(0, gv.RowCount).First(Function(i) CType(gv.GetRow(i), ArcClasses.GridFriendlyArcStep).ArcStep.StepID = stepID)
+                        Assert.True(CType(gv.GetRow(h), ArcClasses.GridFriendlyArcStep).ArcStep.ActionComplete)
+                        f.GetType().GetMethod("gvSteps_RowCellClick", Any).Invoke(f, {gv, New DevExpress.XtraGrid.Views.Grid.RowCellClickEventArgs(New DevExpress.Utils.DXMouseEventArgs(MouseButtons.Left, 1, 5, 5, 0), h, gv.Columns(0), Nothing)})
+                    End Using
+                End Sub)
+        Assert.DoesNotContain(stepID, LoadArcItem(id).StepActions.Select(Function(a) a.StepID))
+    End Sub
+    ' New Invoice Entry (Willow Creek HOA, Greenway Landscaping): a note added on the invoice's Notes
+    ' tab is listed there when the saved invoice is opened again (the tab saved its notes as
+    ' Miscellaneous, its own 19, and loads them as GeneralNote).
+    <Fact>
+    Public Sub InvoiceEntryNote_IsListedWhenTheInvoiceIsOpenedAgain()
+        GetType(AP___Invoice_Entry.frmInvoiceEntry).Assembly.GetType("AP___Invoice_Entry.Globals").GetProperty("DT").SetValue(Nothing, mDB.Data)
+        GetType(Global.Notes.frmNote).Assembly.GetType("Notes.Globals").GetProperty("DT").SetValue(Nothing, mDB.Data)
+        Dim notes As String() = Nothing
+        Sta.Run(Sub()
+                    Caliber.Globals.gCore.LoadStubs()
+                    Using f As New AP___Invoice_Entry.frmInvoiceEntry(AP___Invoice_Entry.frmInvoiceEntry.EntryType.Invoice, 0, 0, SharedObjects.Globals.gUsr, False, Nothing),
+                          answerer As New Timer With {.Interval = 300, .Enabled = True}
+                        AddHandler answerer.Tick, Sub()
+                                                      For Each d In Application.OpenForms.OfType(Of Global.Notes.frmNote)().Where(Function(x) x.Visible).ToArray()
+                                                          Member(d, "txtNote").Text = "Vendor asked for net 30"
+                                                          Member(d, "btnSave").PerformClick()
+                                                      Next
+                                                  End Sub
+                        f.Show()
+                        Dim clients = CType(Member(f, "cboClients"), AP___Invoice_Entry.InvoiceEntryGridLookup)
+                        Dim vendors = CType(Member(f, "cboVendors"), AP___Invoice_Entry.InvoiceEntryGridLookup)
+                        Dim methods = CType(Member(f, "cboPaymentMethods"), ControlsLib.BMComboBox)
+                        WaitFor(Function() clients.Properties.DataSource IsNot Nothing)
+                        clients.EditValue = 1
+                        WaitFor(Function() vendors.Properties.DataSource IsNot Nothing)
+                        vendors.EditValue = 1
+                        WaitFor(Function() methods.Text <> "")
+                        Member(f, "txtInvoiceNumber").Text = "S43-N1"
+                        Dim view = CType(CType(Member(f, "dgILIS"), ControlsLib.BMDataGridView).MainView, DevExpress.XtraGrid.Views.Grid.GridView)
+                        view.FocusedRowHandle = 0
+                        view.SetRowCellValue(0, view.Columns("Description"), "Mowing")
+                        view.SetRowCellValue(0, view.Columns("Expense GL Account"), 8)
+                        view.SetRowCellValue(0, view.Columns("Amount"), 120D)
+                        view.SetRowCellValue(0, view.Columns("Cost Center"), 1)
+                        f.GetType().GetMethod("bbiNewNote_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
+                        Member(f, "btnSave").PerformClick()
+                        WaitFor(Function() CType(Member(f, "curInvoice"), APClasses.Invoice).InvoiceID > 0)
+                        Using g As New AP___Invoice_Entry.frmInvoiceEntry(0, 1, CType(Member(f, "curInvoice"), APClasses.Invoice).InvoiceID, SharedObjects.Globals.gUsr, False, Nothing)
+                            g.Show()
+                            Dim grid = CType(Member(g, "dgNotes"), ControlsLib.DJDataGridView)
+                            WaitFor(Function() grid.AllRows.Count > 0)
+                            notes = grid.AllRows.Select(Function(r) CType(r.Tag, CommonClasses.Note).NoteText).ToArray()
+                        End Using
+                    End Using
+                End Sub)
+        Assert.Equal({"Vendor asked for net 30"}, notes)
+    End Sub
+End Class

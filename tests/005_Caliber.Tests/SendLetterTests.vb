@@ -1,0 +1,62 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+' Owner Accounts > Send Letter, sent (issue 31, point 14): the letter goes through Word to PDF.
+Public Class SendLetterTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Reports.Globals.DT = db.Data
+        Caliber.Globals.DT = db.Data
+        Common_Objects.Globals.DT = db.Data
+        GetType(CaliberPrinting.PrintEngine).Assembly.GetType("CaliberPrinting.Globals").GetProperty("DT").SetValue(Nothing, db.Data)
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+        Caliber.Globals.gCore = New DataCore.Core(db.Data)
+        Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
+    End Sub
+
+    ' The second home of Willow Creek HOA, template "Welcome Letter", Send (frmSendLetter2.btnSend_Click):
+    ' the owner's letter is written as a PDF that holds her own text.
+    <Fact>
+    Public Sub SendLetter_WritesTheOwnersLetterAsPdf()
+        Assert.Contains("(Dear Ana Silva,)", IO.File.ReadAllText(SendWelcomeLetter().FilePathPDF))
+    End Sub
+
+    ' Reports > Letters Report for the client, today (as frmReports_WinForms runs it): the letter sent lists under
+    ' Miscellaneous for the owner's home.
+    <Fact>
+    Public Sub LettersReport_ListsTheLetterSentToTheOwner()
+        SendWelcomeLetter()
+        Dim cp As New CaliberData.ConnectionParameters(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, SharedObjects.Globals.gUsr)
+        Dim report As New Reports.LettersReport(cp, 1, "Willow Creek HOA", True, True, True, True, True, True, True, True, True, Today, Today)
+        Dim er As String = ""
+        Assert.True(report.RunReport(er), er)
+        Assert.Matches("(?s)>Miscellaneous<.*>Welcome Letter<.*>Ana Silva<.*>WCH-0002<", report.mHTML)
+    End Sub
+
+    Private Function SendWelcomeLetter() As Object
+        Dim doc As Object = Nothing
+        Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(New Common_Objects.Client(Caliber.Globals.DT.ConnectionString, Caliber.Globals.DT.URL, Caliber.Globals.DT.ConnectionType, 1) With {.ClientID = 1, .Name = "Willow Creek HOA"})
+        Caliber.Globals.gCore.CurrentUnit = New Common_Objects.Unit(2)
+        Sta.Run(Sub()
+                    ' Message boxes are answered as they come (with No); the status form closes itself.
+                    Using closer As New Timer With {.Interval = 200, .Enabled = True}, f As New frmOwnerAccounts()
+                        AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Modal AndAlso Not TypeOf d Is Common_Objects.frmStatus).ToList().ForEach(Sub(d) d.Close())
+                        f.GetType().GetMethod("LoadUnitAccounts", Any).Invoke(f, {})
+                        f.GetType().GetMethod("bbiSendLetter_ItemClick", Any).Invoke(f, {Nothing, Nothing})
+                        Using letter = Application.OpenForms.OfType(Of frmSendLetter2)().Single()
+                            letter.GetType().GetProperty("cboTemplates", Any).GetValue(letter).Text = "Welcome Letter"
+                            letter.GetType().GetMethod("btnSend_Click", Any).Invoke(letter, {Nothing, EventArgs.Empty})
+                            doc = CType(letter.GetType().GetProperty("cppe", Any).GetValue(letter).Documents, IEnumerable).Cast(Of Object)().Single()
+                        End Using
+                    End Using
+                End Sub)
+        Return doc
+    End Function
+End Class

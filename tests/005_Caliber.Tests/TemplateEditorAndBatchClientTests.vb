@@ -1,0 +1,124 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+' Issue 43, what was left of points 3, 4 and 5: Templates > New makes the first escrow letter template and opens it in the
+' editor; the text typed into a template's document in Templates > Edit Template is stored with its field codes; a client
+' chosen in the Journal Entry Batch grid's new row is taken from the second row on.
+Public Class TemplateEditorAndBatchClientTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Caliber.Globals.DT = mDB.Data
+        Common_Objects.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "Welcome1")
+        Dim er As String = ""
+        Assert.True(mDB.Data.Login(er), er)
+        Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+        Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
+        ' The user's settings folder with its Templates folder, as the program's start leaves it.
+        Caliber.Globals.gUserSettingsPath = StaticObjects.Classes.UnifiedUserSettingsPath.gUnifiedUserSettingsPath
+        IO.Directory.CreateDirectory(Caliber.Globals.gUserSettingsPath & "Templates")
+    End Sub
+
+    Private Shared Function Field(Of T)(target As Object, name As String) As T
+        Dim f As FieldInfo = target.GetType().GetField(name, Any)
+        Return CType(If(f IsNot Nothing, f.GetValue(target), target.GetType().GetProperty(name, Any).GetValue(target)), T)
+    End Function
+
+    Private Shared Function Nodes(list As IEnumerable) As IEnumerable(Of DevExpress.XtraTreeList.Nodes.TreeListNode)
+        Return list.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().SelectMany(Function(n) {n}.Concat(Nodes(n.Nodes)))
+    End Function
+
+    ' The message box the job opens: Yes or OK, as a user answers it; the new template's options: its name and the
+    ' escrow document usage, then Save.
+    Private Shared Sub Answer(name As String)
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToArray()
+            If f.Name = "frmTemplateOptions" Then
+                f.Controls.Find("txtTemplateName", True).Single().Text = name
+                For Each item As DevExpress.XtraEditors.Controls.CheckedListBoxItem In CType(f.Controls.Find("clbUsageTypes", True).Single(), DevExpress.XtraEditors.CheckedListBoxControl).Items
+                    If item.Value.ToString() = "Escrow Document" Then item.CheckState = CheckState.Checked
+                Next
+                CType(f.Controls.Find("btnSave", True).Single(), DevExpress.XtraEditors.SimpleButton).PerformClick()
+            End If
+            f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Visible AndAlso {"OK", "Yes"}.Contains(b.Text.Replace("&", "")))?.PerformClick()
+        Next
+    End Sub
+
+    ' Templates > New on a usage category, for the first escrow document template: it is saved, and its blank document
+    ' opens in the editor (the first template of a usage no template had yet stopped the save with NullReferenceException).
+    <Fact>
+    Public Sub TemplatesNew_FirstEscrowTemplate_IsSavedAndOpensInTheEditor()
+        Dim opened As Boolean = False
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmTemplatesCE(), answerer As New Timer With {.Interval = 300, .Enabled = True}
+                        AddHandler answerer.Tick, Sub() Answer("Escrow letter one")
+                        f.Show()
+                        Dim tree = Field(Of ControlsLib.DJTreeView)(f, "tvMain")
+                        tree.SelectedNode = Nodes(tree.Nodes).First(Function(n) CStr(n.GetValue(0)) = "Violation Letters")
+                        Field(Of DevExpress.XtraBars.BarButtonItem)(f, "tsbNewTemplate").PerformClick()
+                        Dim editor = Application.OpenForms.Cast(Of Form)().SingleOrDefault(Function(x) x.Name = "frmViewEditDocument")
+                        opened = editor IsNot Nothing
+                        If opened Then CType(editor.Controls.Find("btnSaveLetter", True).Single(), Button).PerformClick()
+                    End Using
+                End Sub)
+        Assert.True(opened)
+        Dim usage As Object = Nothing, er As String = ""
+        Assert.True(mDB.Data.SelectScalarObject("SELECT Usage FROM Templates WHERE Name = 'Escrow letter one'", usage, "i", er), er)
+        Assert.Equal(64, CInt(usage))
+    End Sub
+
+    ' Templates > Edit Template on an escrow template with no document: Yes to a blank file, the letter typed into the
+    ' document's window, then Save Changes stores the typed text, its field code marked as the template's.
+    <Fact>
+    Public Sub TemplatesEditor_TypedText_IsStoredWithItsFieldCode()
+        Dim t As New Common_Objects.Template(SharedObjects.Globals.gUsr) With {.Name = "Escrow letter two", .Usage = 64}
+        Dim er As String = ""
+        Assert.True(t.Save(er), er)
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmTemplatesCE(), answerer As New Timer With {.Interval = 300, .Enabled = True}
+                        AddHandler answerer.Tick, Sub() Answer("")
+                        f.Show()
+                        Dim tree = Field(Of ControlsLib.DJTreeView)(f, "tvMain")
+                        For Each n In Nodes(tree.Nodes).ToArray() : n.Expand(False) : Next
+                        tree.SelectedNode = Nodes(tree.Nodes).First(Function(n) CStr(n.GetValue(0)) = "Escrow letter two")
+                        Field(Of DevExpress.XtraBars.BarButtonItem)(f, "tsbEditTemplate").PerformClick()
+                        Dim document = Application.OpenForms.Cast(Of Form)().Single(Function(x) x.GetType().Name = "DocumentWindow")
+                        document.Controls.Find("Text", True).Single().Text = "Escrow status for [OwnerName]."
+                        Dim editor = Application.OpenForms.Cast(Of Form)().Single(Function(x) x.Name = "frmViewEditDocument")
+                        CType(editor.Controls.Find("btnSaveLetter", True).Single(), Button).PerformClick()
+                    End Using
+                End Sub)
+        Dim bin As Byte() = Nothing
+        Assert.True(mDB.Data.DownloadObject(bin, "Templates", "TemplateID", "DocBLOB", t.TemplateID, er), er)
+        Assert.Contains("Escrow status for [OwnerName\v fc:", Text.Encoding.Default.GetString(bin))
+    End Sub
+
+    ' Enter Journal Entry Batch: a client chosen in the grid's new row after the first two (a Willow Creek HOA entry and its
+    ' balancing line) is taken, its code filled in, as the user picks it in the row's Client list and leaves the cell.
+    <Fact>
+    Public Sub JournalEntryBatch_ClientChosenInALaterNewRow_IsTaken()
+        Dim code As Object = Nothing
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmMultiJEs()
+                        f.Show()
+                        Application.DoEvents()
+                        Dim grid = Field(Of DataGridView)(f, "_dgMain")
+                        For Each client In {"Willow Creek HOA", "Willow Creek HOA", "Harbor View Rentals"}
+                            grid.CurrentCell = grid.Rows(grid.NewRowIndex).Cells(0)
+                            grid.BeginEdit(True)
+                            CType(grid.EditingControl, ComboBox).SelectedItem = client
+                            grid.EndEdit()
+                            Application.DoEvents()
+                        Next
+                        code = grid.Rows(grid.NewRowIndex - 1).Cells(1).Value
+                    End Using
+                End Sub)
+        Assert.Equal("HVR", code)
+    End Sub
+
+End Class
