@@ -650,8 +650,9 @@ $$;
 
 -- frmInvoiceEntry, frmVendorCredit: "EXEC LoadVendorsForClientShort <ClientID>[, 'true']" -> the vendors the
 -- association may use (assigned ones first), inactive ones too (the callers list them only for the invoice or credit
--- that names them), with VendorName, Address1 and PaymentTypesTerms ("<types accepted>:<terms>"); the entry form's
--- second argument ('true') asks for the columns both callers get.
+-- that names them), with VendorName, Address1 and PaymentTypesTerms ("<types accepted>:<terms>"). The entry form's
+-- second argument (Extended, 'true') asks for Address1 and ACHActive as well, which the credit form reads neither of
+-- (it reads VendorID, VendorName, VendorCode, IsActive and PaymentTypesTerms): both get every column, so Extended goes unread.
 DROP FUNCTION IF EXISTS LoadVendorsForClientShort(integer);
 CREATE OR REPLACE FUNCTION LoadVendorsForClientShort(ClientID integer, Extended text DEFAULT 'false') RETURNS TABLE (VendorID integer, CompanyName varchar, VendorCode varchar,
   CheckDisplayName varchar, AcctTermsID integer, PaymentTypesAccepted integer, CombinePayments boolean, Requires1099 boolean,

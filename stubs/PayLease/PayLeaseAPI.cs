@@ -1,8 +1,8 @@
 // Stand-in for the PayLease payment gateway client: a plain gateway that keeps the properties and residents
-// it is given in memory (no host is called); it is given no payments, so a resident's transaction history is
-// empty. Only the members the project's files call. It accepts the caller's credentials (the calling
-// program's appSettings PayLeaseUsername and PayLeasePassword) only where they are the ones the setting
-// CALIBER_PAYLEASE_CREDENTIALS names ("username:password").
+// it is given in memory (no host is called); it is given no payments, so a resident it keeps has an empty
+// transaction history, and asking for one it doesn't keep fails. Only the members the project's files call. It
+// accepts the caller's credentials (the calling program's appSettings PayLeaseUsername and PayLeasePassword)
+// only where they are the ones the setting CALIBER_PAYLEASE_CREDENTIALS names ("username:password").
 using System;
 using System.Collections.Generic;
 using System.Configuration;
@@ -59,7 +59,8 @@ namespace PayLease
             residents = _residents.Values
                 .Where(r => string.Equals(r.PropertyID, propertyId, StringComparison.OrdinalIgnoreCase))
                 .Where(r => string.IsNullOrEmpty(residentId) || string.Equals(r.ResidentID, residentId, StringComparison.OrdinalIgnoreCase))
-                .Select(r => new ResidentResponse { ResidentID = r.ResidentID, FirstName = r.FirstName, LastName = r.LastName, Phone = r.Phone, RentAmount = r.Amount })
+                .Select(r => new ResidentResponse { ResidentID = r.ResidentID, SecondaryResidentID = r.SecondaryResidentID, Unit = r.Unit,
+                    FirstName = r.FirstName, LastName = r.LastName, Phone = r.Phone, RentAmount = r.Amount })
                 .ToList();
             return true;
         }
@@ -80,9 +81,15 @@ namespace PayLease
             return true;
         }
 
-        public bool GetResidentTransactionHistory(string secondaryResidentId, ref List<Transaction> transactions, ref string eMsg)
+        // The caller names the resident by the ResidentID it gave SetResidents ("UnitID|ContactID|NameOption").
+        public bool GetResidentTransactionHistory(string residentId, ref List<Transaction> transactions, ref string eMsg)
         {
-            transactions = new List<Transaction>();
+            if (!_residents.ContainsKey(residentId ?? ""))
+            {
+                eMsg = "The gateway holds no resident " + residentId + ".";
+                return false;
+            }
+            transactions = new List<Transaction>(); // it is given no payments
             return true;
         }
     }
