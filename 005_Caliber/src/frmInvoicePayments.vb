@@ -476,8 +476,8 @@ Public Class frmInvoicePayments
                                 Select Case Client.PaymentTypeID
                                     Case Enums.PaymentTypes.ACH_Manual : objPayment.ManualPayment = True : objPayment.PaymentType1 = Client.PaymentTypeID : boolCheckPayment = True
                                     Case Enums.PaymentTypes.ACH_Transfer, Enums.PaymentTypes.ACH : objPayment.ManualPayment = True : objPayment.PaymentType1 = Client.PaymentTypeID : boolCheckPayment = True
-                                    Case Enums.PaymentTypes.Electronic_Manual : objPayment.ManualPayment = True : objPayment.PaymentType1 = Client.PaymentTypeID : boolCheckPayment = True
-                                    Case Enums.PaymentTypes.Electronic_Web : objPayment.ManualPayment = True : objPayment.PaymentType1 = Client.PaymentTypeID : boolCheckPayment = True
+                                    Case Enums.PaymentTypes.Avid : objPayment.ManualPayment = True : objPayment.PaymentType1 = Client.PaymentTypeID : boolCheckPayment = True
+                                    Case Enums.PaymentTypes.Veltalix : objPayment.ManualPayment = True : objPayment.PaymentType1 = Client.PaymentTypeID : boolCheckPayment = True
                                     Case Enums.PaymentTypes.International_Wire : objPayment.ManualPayment = True : objPayment.PaymentType1 = Client.PaymentTypeID : boolCheckPayment = True
                                     Case Enums.PaymentTypes.Check : objPayment.ManualPayment = False : objPayment.PaymentType1 = Client.PaymentTypeID
                                     Case Enums.PaymentTypes.Letter_Of_Credit : objPayment.ManualPayment = True : objPayment.PaymentType1 = Client.PaymentTypeID : boolCheckPayment = True

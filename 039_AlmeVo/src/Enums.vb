@@ -2420,9 +2420,6 @@ Public Class Enums
         Invoice
         Payment
         <Description("Non-Billable")> NonBillable
-        ' Names the program (005) uses that no member above stands for.
-        AR_Fee = 3
-        AR_Interest = 4
     End Enum
 
     Public Enum MMContactDefaultTypes
@@ -3197,18 +3194,11 @@ Public Class Enums
         TBD = -8 ' when PaymentType is To be determined ie scheduled payment
         <Description("Veltalix")>
         <Custom(PAYMENT_TYPE_AP_VALUE, "512")> Veltalix = -9
-        ' Electronic_Web and Electronic_Manual (below) stand where they do so that ToString of their
-        ' values (the invoice viewer's Payment Type) still gives Veltalix and Avid: Mono names a value
-        ' by a search of all names sorted by value, and where an alias stands decides which it finds.
-        <Description("Veltalix")>
-        <Custom(PAYMENT_TYPE_AP_VALUE, "512")> Electronic_Web = Veltalix
         <Description("Avid")>
         <Custom(PAYMENT_TYPE_AP_VALUE, "1024")> Avid = -10
         FrontEndEDI = 35
         ' Names the AP classes (035, 073) use that no member above stands for.
         ManualExistingSeries = -2
-        <Description("Avid")>
-        <Custom(PAYMENT_TYPE_AP_VALUE, "1024")> Electronic_Manual = Avid
         Undefined = -12
         PostingBatchCheck = -13
         CreditMemoSelection = -14
@@ -3246,12 +3236,10 @@ Public Class Enums
         CreditPayments = 14
         ' Names the 005 (Caliber) files use.
         ACHIAT = 15
-        CentralDispersing = 16
         CreditAdjustment = 17
         NEFTADaily = 18
         NEFTAMonthCheck = 19
         NEFTAWeekCheck = 20
-        ThirdParty = 21
         UnitAccountACH = 22
         ' Names the program's (005) invoice payment forms use.
         None = 23
@@ -3268,11 +3256,7 @@ Public Class Enums
         Checks = -73
         LegacyCheck = -74
         EFT = -75
-        AvidPayments = -76
         ACHPayment_AnylineOLB = -60
-        AvidFundsTransfer = -61
-        <Description("Avid")>
-        <Custom(PAYMENT_TYPE_AP_VALUE, "1024")> AvidPayCard = Avid
         CheckACS = -63
         CheckQUAVENO = -64
         EFTDraft = -65
@@ -3281,8 +3265,6 @@ Public Class Enums
         ManualCheckQUAVENO = -68
         ManualEFT = -69
         ManualWire = -70
-        <Description("Veltalix")>
-        <Custom(PAYMENT_TYPE_AP_VALUE, "512")> VeltalixPayCard = Veltalix
         WireTransferDraft = -72
     End Enum
 

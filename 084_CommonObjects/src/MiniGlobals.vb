@@ -155,6 +155,7 @@ Public Class MiniGlobals
             Try ' GDI's own call: where gdi32 lacks it (Mono), the font stays in the private collection alone
                 AddFontMemResourceEx(buffer, data.Length, 0, numFonts)
             Catch ex As TypeLoadException
+                ' Not logged, as no Catch in this file logs: under Mono every font load lands here, and the callers draw with pfc.
             End Try
             System.Runtime.InteropServices.Marshal.FreeHGlobal(buffer)
         Next

@@ -199,7 +199,7 @@ Partial Public Class frmManagementCompanySettings
 				Dim defaultPaymentOptions = gMgmtCO.AcceptedPaymentTypes
 				If gMgmtCO.AllowVeltalixPayAutomation = False Then
 					If wasVeltalixEnabled = True Then
-						Dim veltalixPayID = CType(PaymentTypes.VeltalixPayCard, Integer)
+						Dim veltalixPayID = CType(PaymentTypes.Veltalix, Integer)
 						Dim telmeviaPaymentAttributeValue = AlmeVo.EnumExtensions.GetValueFromCustomAttribute(CType(veltalixPayID, PaymentTypes), Nothing)
 						If telmeviaPaymentAttributeValue IsNot Nothing Then
 							' The payment type's attribute value is parsed as an integer and
@@ -212,7 +212,7 @@ Partial Public Class frmManagementCompanySettings
 				End If
 				If gMgmtCO.AllowAvidPayAutomation = False Then
 					If wasAvidPayEnabled = True Then
-						Dim avidPayID = CType(PaymentTypes.AvidPayCard, Integer)
+						Dim avidPayID = CType(PaymentTypes.Avid, Integer)
 						Dim telmeviaPaymentAttributeValue = AlmeVo.EnumExtensions.GetValueFromCustomAttribute(CType(avidPayID, PaymentTypes), Nothing)
 						If telmeviaPaymentAttributeValue IsNot Nothing Then
 							defaultPaymentOptions = defaultPaymentOptions - Integer.Parse(telmeviaPaymentAttributeValue)
