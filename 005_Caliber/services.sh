@@ -28,6 +28,7 @@ fi
 # CALIBER_CUPS_PORT (6310), from a config folder of its own, with one queue, CaliberPDF, the default printer, that
 # writes each print job as a PDF file into $appdata/printed. cups-pdf reads its settings from /etc/cups only, so
 # cupsd runs in a mount namespace of its own that sees the folder's cups-pdf.conf there (root, as cups-pdf needs).
+# CUPS_SERVER names it to the program once the queue runs.
 if [ -z "${CUPS_SERVER:-}" ] && command -v cupsd >/dev/null; then
   port="${CALIBER_CUPS_PORT:-6310}"; cups="${TMPDIR:-/tmp}/caliber-cups-$(echo "$appdata" | md5sum | cut -c1-8)"
   rm -rf "$cups"; mkdir -p "$cups" "$appdata/printed"; cp -r /etc/cups/. "$cups/"; mkdir -p "$cups/spool/tmp" "$cups/cache" "$cups/state" "$cups/log"
@@ -40,7 +41,7 @@ if [ -z "${CUPS_SERVER:-}" ] && command -v cupsd >/dev/null; then
   for _ in $(seq 50); do lpstat -h "$cups/cups.sock" -r 2>/dev/null | grep -q "is running" && break; sleep 0.2; done
   lpadmin -h "$cups/cups.sock" -p CaliberPDF -E -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd -o PageSize=Letter >>"$appdata/cups.log" 2>&1
   lpadmin -h "$cups/cups.sock" -d CaliberPDF >>"$appdata/cups.log" 2>&1
-  echo "export CUPS_SERVER=localhost:$port"
+  lpstat -h "$cups/cups.sock" -p CaliberPDF >/dev/null 2>&1 && echo "export CUPS_SERVER=localhost:$port"
 fi
 
 # A mail server (Debian's python3-aiosmtpd) for the program's own SMTP mail (E-mail Settings: server localhost, port
