@@ -2972,7 +2972,7 @@ Public Class Enums
         Chargeback = 405
         ' Names the 005 (Caliber) files use.
         ACCT = 406
-        AccountContact = 407
+        AccountContact = Contact
         ArcAction = 408
         ArcPrintedDocument = 409
         ArcRequest = Architectural
@@ -3331,7 +3331,7 @@ Public Class Enums
         ComplianceMode = Compliance
         MaintenanceMode = Maintenance
         Normal = Maintenance
-        Obligation = 9
+        Obligation = Compliance
         UnitListOnly = 10
         ' Names the program (005) uses (delinquency, deposit, plat map and viewer forms).
         APTaxAccounts = 11
@@ -3342,7 +3342,7 @@ Public Class Enums
         FullPlatMap = 14
         General = 15
         IAQ = 16
-        Inspect = 17
+        Inspect = Compliance
         Inspector = 18
         Locations = 19
         MaintenanceItems = Maintenance

@@ -1764,10 +1764,11 @@ LANGUAGE sql STABLE AS $$
 $$;
 
 -- Group.LoadColorBitmasks: "EXEC LoadColorBitmasksForGroup <GroupID>" -> the group's homes (RefType Unit = 3)
--- with their violation and maintenance color bits.
+-- and common areas (RefType 4) with their violation and maintenance color bits, from their open violations and work orders.
 CREATE OR REPLACE FUNCTION LoadColorBitmasksForGroup(p_GroupID integer) RETURNS TABLE (RefType integer, RefID integer, ViolationBitmask integer, MaintenanceBitmask integer)
 LANGUAGE sql STABLE AS $$
-  SELECT 3, u.UnitID, coalesce(u.ViolationBitmask, 0), coalesce(u.MaintenanceBitmask, 0) FROM Units u WHERE u.GroupID = $1 AND NOT u.IsDeleted
+  SELECT 3, u.UnitID, GetColorBitmask(3, u.UnitID, 0), GetColorBitmask(3, u.UnitID, 1) FROM Units u WHERE u.GroupID = $1 AND NOT u.IsDeleted
+  UNION ALL SELECT 4, c.CommonAreaID, 0, GetColorBitmask(4, c.CommonAreaID, 1) FROM CommonAreas c WHERE c.GroupID = $1 AND NOT c.IsDeleted
 $$;
 
 -- frmReclassExpense, frmVendorCredit: "EXEC LoadCostCenters <ClientID>" -> the client's cost centers.

@@ -122,18 +122,19 @@ LANGUAGE sql STABLE AS $$
 $$;
 
 -- DataCore.Units.LoadStubs: "EXEC LoadStub_Units <GroupID>" -> the group's homes (Unit(row, True)), each with the area drawn
--- for it on the group's plat map (PlatMappings, ItemType 0 a home), which the plat mapper draws.
+-- for it on the group's plat map (PlatMappings, ItemType 0 a home), which the plat mapper draws, and its violation and
+-- maintenance color bits (GetColorBitmask), which the unit list and plat map colour by.
 DROP FUNCTION IF EXISTS LoadStub_Units(integer);
 CREATE OR REPLACE FUNCTION LoadStub_Units(GroupID integer)
 RETURNS TABLE (UnitID integer, GroupID integer, ClientID integer, LotNumber integer, UnitNumber varchar, Address1 varchar, Block varchar,
   CurrentPrimaryOwnerDisplayName text, Address2 varchar, City varchar, State varchar, ZipCode varchar, Country varchar, InActive boolean,
-  PolyID integer, PolyData text)
+  PolyID integer, PolyData text, ViolationBitmask integer, MaintenanceBitmask integer)
 LANGUAGE sql STABLE AS $$
   SELECT u.UnitID, u.GroupID, u.ClientID, u.LotNumber, u.UnitNumber, u.Address1, u.Block,
     (SELECT trim(COALESCE(c.FirstName, '') || ' ' || COALESCE(c.LastName, '')) FROM UnitAccounts a JOIN LinkContactToUnitAccount l ON l.UnitAccountID = a.UnitAccountID
        JOIN Contacts c ON c.ContactID = l.ContactID
      WHERE a.UnitID = u.UnitID AND a.IsCurrent AND NOT a.IsDeleted AND NOT c.IsDeleted ORDER BY l.IsPrimary DESC, c.ContactID LIMIT 1),
-    u.Address2, u.City, u.State, u.ZipCode, u.Country, u.InActive, m.PolyID, m.PolyData
+    u.Address2, u.City, u.State, u.ZipCode, u.Country, u.InActive, m.PolyID, m.PolyData, GetColorBitmask(3, u.UnitID, 0), GetColorBitmask(3, u.UnitID, 1)
   FROM Units u LEFT JOIN LATERAL (SELECT x.PolyID, x.PolyData FROM PlatMappings x WHERE x.ItemType = 0 AND x.RefID = u.UnitID AND NOT x.IsDeleted
                                   ORDER BY x.PolyID DESC LIMIT 1) m ON true
   WHERE u.GroupID = $1 AND NOT u.IsDeleted ORDER BY u.LotNumber, u.UnitID
