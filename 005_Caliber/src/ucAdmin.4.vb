@@ -159,6 +159,8 @@ Partial Public Class ucAdmin
             Case "Deposits Viewer"
                 If fDP Is Nothing And bVisible Then
                     LoadDepositsViewerWindow()
+                    ' The window made now was not there for the loop above to show: show it as the loop does.
+                    If fDP IsNot Nothing Then ToggleToolbox1(tbox, bVisible)
                 End If
             Case "Delinquency Viewer"
                 If bVisible AndAlso fDV Is Nothing And bVisible Then

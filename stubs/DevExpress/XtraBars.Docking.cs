@@ -103,8 +103,35 @@ namespace DevExpress.XtraBars.Docking
             {
                 if (form == value) return;
                 var old = form; form = value;
+                if (old != null) old.Layout -= FitPanels;
+                if (form != null) form.Layout += FitPanels;
                 foreach (var p in RootPanels) { if (p.Parent == old) old?.Controls.Remove(p); p.Place(); }
             }
+        }
+
+        bool fitting;
+        /// <summary>The panels shown on the form's sides share its room: where those of one axis (top and bottom, or left
+        /// and right) want more than three quarters of what the form's other docked controls leave, each gets its share
+        /// in proportion to its own size (kept for when there is room again), so that none lies over another.</summary>
+        void FitPanels(object sender, LayoutEventArgs e)
+        {
+            if (fitting || form == null || !form.Visible) return;
+            fitting = true;
+            try
+            {
+                foreach (var across in new[] { false, true })
+                {
+                    Func<Control, bool> onAxis = c => across ? c.Dock == System.Windows.Forms.DockStyle.Left || c.Dock == System.Windows.Forms.DockStyle.Right
+                                                             : c.Dock == System.Windows.Forms.DockStyle.Top || c.Dock == System.Windows.Forms.DockStyle.Bottom;
+                    var panels = RootPanels.Where(p => p.Parent == form && p.Visibility == DockVisibility.Visible && onAxis(p)).ToList();
+                    int room = (across ? form.DisplayRectangle.Width : form.DisplayRectangle.Height)
+                               - form.Controls.Cast<Control>().Where(c => c.Visible && !panels.Contains(c as DockPanel) && onAxis(c)).Sum(c => across ? c.Width : c.Height);
+                    int want = panels.Sum(p => p.OwnLength);
+                    double share = want > 0 && want > room * 3 / 4 ? Math.Max(room * 3 / 4, 0) / (double)want : 1;
+                    foreach (var p in panels) p.FitTo((int)(p.OwnLength * share));
+                }
+            }
+            finally { fitting = false; }
         }
 
         /// <summary>Makes a new root panel docked to that side of the form.</summary>
@@ -347,6 +374,17 @@ namespace DevExpress.XtraBars.Docking
             }
         }
 
+        bool fitted;
+        /// <summary>The panel's own length across its side (its width on the left or right, else its height).</summary>
+        internal int OwnLength => dock == DockingStyle.Left || dock == DockingStyle.Right ? fullSize.Width : fullSize.Height;
+        /// <summary>Gives the panel the length its side has room for, keeping its own size.</summary>
+        internal void FitTo(int length)
+        {
+            fitted = true;
+            if (dock == DockingStyle.Left || dock == DockingStyle.Right) base.Width = length; else base.Height = length;
+            fitted = false;
+        }
+
         void ApplySize()
         {
             if (dock == DockingStyle.Left || dock == DockingStyle.Right) base.Width = fullSize.Width;
@@ -356,6 +394,7 @@ namespace DevExpress.XtraBars.Docking
         protected override void OnSizeChanged(EventArgs e)
         {
             base.OnSizeChanged(e);
+            if (fitted) return;
             if (dock == DockingStyle.Left || dock == DockingStyle.Right) fullSize.Width = Width;
             else if (dock == DockingStyle.Top || dock == DockingStyle.Bottom) fullSize.Height = Height;
             else if (dock == DockingStyle.Float) fullSize = Size;
