@@ -222,13 +222,15 @@ UNION ALL
 SELECT 2, RolePropertyID FROM RoleProperties
 WHERE RolePropertyName IN ('Manage Unit Contacts (limited)', 'Manage Unit Info (limited)', 'View Client Info', 'View Vendors');
 
-INSERT INTO Employees (FirstName, LastName, Email, DivisionID, RoleID, Title, Phone) VALUES
-  ('Maria', 'Lopez', 'maria.lopez@example.com', 1, 1, 'Administrator', '555-0101'),
-  ('Daniel', 'Kim', 'daniel.kim@example.com', 1, 2, 'Community Manager', '555-0102');
-INSERT INTO DivisionEmployeeAssignments (DivisionID, EmployeeID) VALUES (1, 1), (1, 2);
+-- EmployeeID 2 stays free: the program keeps it for its own administrator and leaves it out of Admin > Users.
+INSERT INTO Employees (EmployeeID, FirstName, LastName, Email, DivisionID, RoleID, Title, Phone) VALUES
+  (1, 'Maria', 'Lopez', 'maria.lopez@example.com', 1, 1, 'Administrator', '555-0101'),
+  (3, 'Daniel', 'Kim', 'daniel.kim@example.com', 1, 2, 'Community Manager', '555-0102');
+SELECT setval(pg_get_serial_sequence('employees', 'employeeid'), 3);
+INSERT INTO DivisionEmployeeAssignments (DivisionID, EmployeeID) VALUES (1, 1), (1, 3);
 INSERT INTO Logins (Username, Password, UserType, RefID) VALUES
   ('manager', 'VbcyS5ZHgvfcyhEZiYQ16g==', 0, 1),
-  ('assistant', 'VbcyS5ZHgvfcyhEZiYQ16g==', 0, 2);
+  ('assistant', 'VbcyS5ZHgvfcyhEZiYQ16g==', 0, 3);
 
 -- The associations; MainModule 1 is the rental module. Their retained earnings and AP accounts
 -- are set below, once the chart of accounts is in.
@@ -236,7 +238,7 @@ INSERT INTO Clients (ClientName, LegalName, ClientCode, FYStartMonth, DivisionID
                      BillingAddress1, BillingCity, BillingState, BillingZip, StatementLateDays, StatementLateFee) VALUES
   ('Willow Creek HOA', 'Willow Creek Homeowners Association', 'WCH', 1, 1, 0, 1, true, '93-1000001',
    '100 Harbor Way', 'Springfield', 'OR', '97477', 15, 25),
-  ('Harbor View Rentals', 'Harbor View Rental Owners Association', 'HVR', 7, 1, 1, 2, true, '93-1000002',
+  ('Harbor View Rentals', 'Harbor View Rental Owners Association', 'HVR', 7, 1, 1, 3, true, '93-1000002',
    '100 Harbor Way', 'Springfield', 'OR', '97477', 10, 35);
 
 -- Chart of accounts: types, banks, then each association's accounts (the bank accounts are linked
@@ -337,7 +339,7 @@ ORDER BY a.ARTransactionID, s.Debit DESC;
 INSERT INTO Vendors (CompanyName, VendorCode, Address1, City, State, Zip, Country, Phone, Email, PrimaryContactName, Requires1099) VALUES
   ('Greenway Landscaping', 'GREEN', '77 Meadow Rd', 'Springfield', 'OR', '97477', 'USA', '555-0400', 'office@greenway.example.com', 'Lena Ortiz', true),
   ('Bright Spark Electric', 'SPARK', '9 Volt Ave', 'Springfield', 'OR', '97477', 'USA', '555-0500', 'service@brightspark.example.com', 'Sam Patel', true);
-INSERT INTO VendorAssignments (VendorID, RefID, RefType, DoNotAllow) VALUES (1, 1, 1, false), (2, 2, 1, false);
+INSERT INTO VendorAssignments (VendorID, RefID, RefType, DoNotAllow) VALUES (1, 1, 1, false), (2, 2, 1, false), (2, 1, 1, false);
 INSERT INTO Invoices (ClientID, PayeeType, PayeeID, InvoiceNumber, InvoiceDate, DueDate, Amount, APGLAccountID, Received, ReceivedDate, CreatedBy) VALUES
   (1, 14, 1, 'GL-1001', '2026-01-05', '2026-02-04', 450, 4, true, '2026-01-06', 1),
   (2, 14, 2, 'BSE-2001', '2026-01-12', '2026-02-11', 275, 13, true, '2026-01-13', 1);
@@ -726,11 +728,11 @@ INSERT INTO RecurringWOCategories (Category) VALUES ('Seasonal'), ('Monthly');
 INSERT INTO MaintenanceProblems (WorkOrderNumber, ClientID, GroupID, RefType, RefID, KBCatID, KBItemID, InspectorID, ProblemDate, Print, Description,
                                  Source, Status, VendorID, DeadlineDate, AssignedTo, Recurring, RecInvCategoryID, SchFrequency, ProblemStatusID)
 VALUES ('WO-1001', 1, 1, 3, 1, 1, 1, 1, '2026-01-12', false, 'Front lawn needs mowing', 0, 0, 1, '2026-01-26', 1, true, 1, 0, 1),
-       ('WO-1002', 1, 1, 3, 2, 2, 3, 2, '2026-02-03', false, 'Leak at the water meter', 0, 0, 2, '2026-02-10', 2, true, 2, 0, 2);
+       ('WO-1002', 1, 1, 3, 2, 2, 3, 3, '2026-02-03', false, 'Leak at the water meter', 0, 0, 2, '2026-02-10', 2, true, 2, 0, 2);
 INSERT INTO NoteCategories (NoteType, CategoryName) VALUES (0, 'General');
 INSERT INTO Notes (RefType, RefID, Type, Note, NoteDate, InternalViewOnly, BoardMembersOK, CategoryID, AuthorID)
 VALUES (1, 1, 0, 'Annual meeting set for March', '2026-01-20', false, false, 1, 1),
-       (3, 1, 0, 'Owner asked about the fence rules', '2026-01-22', false, false, 1, 2),
+       (3, 1, 0, 'Owner asked about the fence rules', '2026-01-22', false, false, 1, 3),
        (6, 1, 0, 'Vendor confirmed the mowing schedule', '2026-01-13', true, false, 1, 1);
 INSERT INTO Insurance (Name, RefType, RefID, InsuranceCompany, PolicyNumber, BeginDate, ExpirationDate, Amount, Deductible, InsuranceTypeID)
 VALUES ('General liability', 14, 1, 'Cascade Mutual', 'GL-55012', '2025-07-01', '2027-06-30', 1000000, 1000, 1),
@@ -858,7 +860,7 @@ SELECT p.ProcessID, true, d, o FROM NotificationProcesses p, (VALUES (14, 1), (3
 INSERT INTO Violations (ClientID, GroupID, UnitID, UnitAccountID, ViolationDate, ViolationNumber, KBCatID, KBItemID, InspectorID, Status, Description)
 VALUES (1, 1, 1, 1, LOCALTIMESTAMP::date - 3, 'V-2001', 1, 1, 1, 0, 'Grass over six inches'),
        (1, 1, 2, 2, LOCALTIMESTAMP::date - 20, 'V-2002', 1, 2, 1, 2, 'Dead tree in the front yard'),
-       (1, 1, 3, 3, LOCALTIMESTAMP::date - 60, 'V-2003', 1, 1, 2, 1, 'Grass over six inches');
+       (1, 1, 3, 3, LOCALTIMESTAMP::date - 60, 'V-2003', 1, 1, 3, 1, 'Grass over six inches');
 INSERT INTO DelinquencyProcesses (ProcessName, ProcessType) VALUES ('Standard collections', 1);
 INSERT INTO DelinquencyStages (ProcessID, StageName, StageCode, DisplayOrder)
 SELECT p.ProcessID, n, c, o FROM DelinquencyProcesses p, (VALUES ('Reminder letter', 'REM', 1), ('Final notice', 'FIN', 2)) s(n, c, o)
@@ -1017,10 +1019,8 @@ VALUES (5, 'ACH file generated for Willow Creek HOA', LOCALTIMESTAMP - interval 
 INSERT INTO AlertLinks (AlertID, UserID, UserType, Handled, IsDisplayed, HandledDate)
 SELECT a.AlertID, 1, 0, true, true, a.AlertDate FROM Alerts a WHERE a.AlertText IN ('ACH file generated for Willow Creek HOA', 'The office closes at noon on Friday');
 -- Alerts > Create Global Alert: the alert kind of global messages (event type 0, static, as the alert engine reads it through
--- GetAlertIDByType), which both employees take (Manage Alert Subscriptions), so a global alert reaches their Alerts toolboxes.
+-- GetAlertIDByType); the engine hands a global alert to every employee (no one subscribes to it).
 INSERT INTO AlertTypes (AlertTypeID, AlertTypeText, IsStatic, Enabled, CreatedBy) VALUES (0, 'Global Message', true, true, 1);
-INSERT INTO AlertSubscriptions (AlertTypeID, UserID, Enabled, ModifiedBy)
-SELECT t.ID, e.EmployeeID, true, 1 FROM AlertTypes t, Employees e WHERE t.AlertTypeID = 0 AND t.IsStatic AND e.Email IN ('maria.lopez@example.com', 'daniel.kim@example.com');
 INSERT INTO ArcSteps (ClientID, StageID, StepType, StepText, DisplayOrder, ResponsibleParty, AppliesToAll)
 SELECT 0, s.ID, 0, x.t, x.o, 0, true FROM ArchitecturalStages s, (VALUES ('Application received', 1), ('Site visit', 2)) x(t, o) WHERE s.StageCode = 'REV';
 INSERT INTO ArcProcessTypeLinks (ProcessID, TypeID) SELECT p.ProcessID, t.ID FROM NotificationProcesses p, ArchitecturalTypes t

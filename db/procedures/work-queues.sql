@@ -2136,14 +2136,14 @@ CREATE VIEW ProblemViewerRow AS
       coalesce(v.CompanyName, v.VendorName)::varchar AS Vendor, p.AssignedTo, a.Name::varchar AS AssignedToName,
       p.RequestedBy, p.Description, p.ProblemDate, p.ProblemDate AS ViolationDate,
       CASE WHEN p.DeadlineDate > '1901-01-01' THEN p.DeadlineDate END AS DeadlineDate,
-      p.Status, p.Print, la.ActionDate AS LastVActionDate, CASE WHEN la.Printed THEN NULL ELSE coalesce(la.TemplateName, p.PrintTemplateName) END::varchar AS TemplateName,
+      p.Status, p.Print, la.ActionDate AS LastVActionDate, CASE WHEN la.Printed THEN NULL ELSE coalesce(nullif(p.PrintTemplateName, ''), la.TemplateName) END::varchar AS TemplateName,
       coalesce(CASE WHEN la.DeadlineDate > '1901-01-01' THEN la.DeadlineDate END, CASE WHEN p.DeadlineDate > '1901-01-01' THEN p.DeadlineDate END,
                p.ProblemDate) AS NextActionDate,
       (SELECT n.Note::text FROM Notes n WHERE n.RefType = 6 AND n.RefID = p.ProblemID AND NOT n.IsDeleted ORDER BY n.NoteDate DESC, n.NoteID DESC LIMIT 1) AS MostRecentNote,
       (SELECT string_agg(n.Note::text, E'\n' ORDER BY n.NoteDate, n.NoteID) FROM Notes n WHERE n.RefType = 6 AND n.RefID = p.ProblemID AND NOT n.IsDeleted) AS AllNotes,
       iv.Invoiced, c.InActive AS ClientInactive, c.DivisionID, p.IsDeleted,
       (SELECT max(x.ActionDate) FROM ProblemActions x WHERE x.ProblemID = p.ProblemID AND NOT x.IsDeleted AND x.ActionType = 1) AS ClosedDate,
-      la.PActionID AS ProblemActionID, CASE WHEN la.Printed THEN NULL ELSE coalesce(la.TemplateID, p.PrintTemplateID) END AS TemplateID,
+      la.PActionID AS ProblemActionID, CASE WHEN la.Printed THEN NULL ELSE coalesce(nullif(p.PrintTemplateID, 0), la.TemplateID) END AS TemplateID,
       p.PrintTemplateID, p.Source, p.LocX, p.LocY, p.Latitude, p.Longitude
     FROM MaintenanceProblems p
       LEFT JOIN Clients c ON c.ClientID = p.ClientID LEFT JOIN Groups g ON g.GroupID = p.GroupID
