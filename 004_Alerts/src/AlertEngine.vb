@@ -500,6 +500,7 @@ Public Class AlertEngine
                         bIsUserNote = True
                     Case Enums.AlertEventTypes.GlobalMessage
                         bIsWholeSale = True
+                        bIsUserNote = True
                     ' Only alerts sourced from a member payment go through refund link handling.
                     ' Any other source goes down the static path.
                     Case Enums.AlertEventTypes.Refund_Reversal_PaymentNotCompleted, Enums.AlertEventTypes.Refund_Reversal_VerificationStatusUnknown, Enums.AlertEventTypes.Refund_Reversal_NoPaymentFound, Enums.AlertEventTypes.Refund_Reversal_SingleEmployeeMultiPayment, Enums.AlertEventTypes.Refund_Reversal_DuplicatePayment

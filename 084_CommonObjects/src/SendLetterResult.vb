@@ -28,7 +28,7 @@ Public Class SendLetterResult
       Dim sCombinedSql As String = ""
       ' Types other than these three leave Recipient and Address unset.
       Select Case RecipientType
-        Case Enums.ObjectTypes.Tenant
+        Case Enums.ObjectTypes.Tenant, Enums.ObjectTypes.Contact
           ' A positive id reads the contact directly; otherwise the name is the client's
           ' ResidentLabel, defaulting to 'Resident', and the address is that of the unit linked to
           ' the contact with the id's absolute value.
