@@ -105,7 +105,9 @@ Partial Public Class frmCentralDisbursing
                         If pGeNewGLE IsNot Nothing Or pGeNewGLE_reverse IsNot Nothing Then '' A GL needs to be reversed
                             Dim GLList As New ArrayList
                             Dim gl As New GeneralLedgerEntry
-                            gl.AccountID = cdp.AccountID
+                            ' The debit gives back what the transfer credited: the account of its credit line (the
+                            ' payment's own AccountID is the bank its check is drawn on).
+                            gl.AccountID = If(pGeNewGLE IsNot Nothing, pGeNewGLE.AccountID, cdp.AccountID)
                             gl.Amount = cdp.Amount
                             gl.ClientID = -1
                             gl.CostCenterID = 0

@@ -1235,12 +1235,22 @@ $$;
 CREATE OR REPLACE FUNCTION LoadRentalAPPostingCodes(ClientID integer) RETURNS SETOF PostingCodes
 LANGUAGE sql STABLE AS $$ SELECT p.* FROM PostingCodes p WHERE p.ClientID = $1 AND p.Type = 0 AND NOT p.IsDeleted ORDER BY p.PostingCode $$;
 
--- frmInvoiceEntry (rental remittance): "EXEC [LoadRentalOwnersForAP] <ClientID>" -> the owners' accounts and their units.
-CREATE OR REPLACE FUNCTION LoadRentalOwnersForAP(ClientID integer) RETURNS TABLE (UnitAccountID integer, UnitID integer, AccountNumber varchar,
-  OwnerName varchar, Address1 varchar, UnitNumber varchar)
+-- frmInvoiceEntry (rental remittance), RentalOwnerAP: "EXEC [LoadRentalOwnersForAP] <ClientID>" -> the rental addresses of the
+-- association's units: a row for each owner account (AccountType 0: the RO columns, no tenant) and each tenant account (AccountType 1:
+-- the Tenant columns, with the unit's current owner account in the RO columns), with the unit and its group's cost center.
+DROP FUNCTION IF EXISTS LoadRentalOwnersForAP(integer);
+CREATE OR REPLACE FUNCTION LoadRentalOwnersForAP(ClientID integer) RETURNS TABLE (ROUnitAccountID integer, ROAccountNumber varchar,
+  RODisplayName varchar, TenantUnitAccountID integer, TenantAccountNumber varchar, TenantDisplayName varchar, UnitID integer, Address1 varchar,
+  Address2 varchar, LotNumber varchar, UnitNumber varchar, RentalIdentifier varchar, CostCenterID integer)
 LANGUAGE sql STABLE AS $$
-  SELECT ua.UnitAccountID, ua.UnitID, ua.AccountNumber, ap_payeename(13, ua.UnitAccountID), u.Address1, u.UnitNumber::varchar
-  FROM UnitAccounts ua JOIN Units u ON u.UnitID = ua.UnitID WHERE ua.ClientID = $1 ORDER BY ua.AccountNumber
+  SELECT o.UnitAccountID, o.AccountNumber, ap_payeename(13, o.UnitAccountID), t.UnitAccountID, t.AccountNumber, ap_payeename(13, t.UnitAccountID),
+    u.UnitID, u.Address1, u.Address2, u.LotNumber::varchar, u.UnitNumber, u.RentalIdentifier, coalesce(g.CostCenterID, 0)
+  FROM UnitAccounts ua JOIN Units u ON u.UnitID = ua.UnitID LEFT JOIN Groups g ON g.GroupID = u.GroupID
+  LEFT JOIN UnitAccounts t ON t.UnitAccountID = ua.UnitAccountID AND ua.AccountType = 1
+  LEFT JOIN UnitAccounts o ON o.UnitAccountID = CASE WHEN ua.AccountType = 1 THEN (SELECT x.UnitAccountID FROM UnitAccounts x WHERE x.UnitID = ua.UnitID
+    AND coalesce(x.AccountType, 0) = 0 AND NOT x.IsDeleted ORDER BY x.IsCurrent DESC, x.StartDate DESC NULLS LAST LIMIT 1) ELSE ua.UnitAccountID END
+  WHERE ua.ClientID = $1 AND NOT ua.IsDeleted AND coalesce(ua.AccountType, 0) IN (0, 1)
+  ORDER BY u.Address1, u.UnitNumber, ua.AccountType, ua.AccountNumber
 $$;
 
 -- Check printing, 082: "EXEC LoadClient <ClientID>" -> the association.
@@ -1380,22 +1390,30 @@ $$;
 CREATE OR REPLACE FUNCTION LoadMCInvoices(ProblemID integer, ClientID integer) RETURNS SETOF APInvoiceRow
 LANGUAGE sql STABLE AS $$ SELECT r.* FROM ap_invoicerows(NULL) r WHERE r.ClientID = $2 AND NOT r.Voided ORDER BY r.InvoiceDate DESC $$;
 
--- frmRemitFundsForRentalOwners: "[LoadRentalGroupRemittanceItemsByDate]" @ClientID, @GroupID, @EndDate -> the
--- owners' transactions up to the date, one row each (an account's rows together), as the form totals and remits them:
--- the owner (PayeeName), the account's and unit's minimum balance, the transaction's Balance, accounts and cost center.
+-- frmRemitFundsForRentalOwners: "[LoadRentalGroupRemittanceItemsByDate]" @ClientID, @GroupID, @EndDate -> the funds
+-- received for each owner up to the date, one row a receipt (an account's rows together), as the form totals and remits them:
+-- the owner (PayeeName), ACH (an active ACH bank account on file for the account), the minimum kept back (the unit's
+-- stored owner minimum, RentalMinimum; an account has one unit, so the account's minimum is its unit's), the receipt's
+-- Balance (what it brought in and the account's remittances and refunds have not yet paid out, oldest receipts paid out first),
+-- its accounts (the cash it went to is debited) and cost center.
 DROP FUNCTION IF EXISTS LoadRentalGroupRemittanceItemsByDate(integer, integer, timestamp);
 CREATE OR REPLACE FUNCTION LoadRentalGroupRemittanceItemsByDate(ClientID integer, GroupID integer, EndDate timestamp) RETURNS TABLE (UnitAccountID integer,
   ClientID integer, AccountNumber varchar, PayeeName varchar, CostCenterID integer, CostCenter varchar, RentalMinimumBalance numeric,
   RentalUnitID integer, UnitRentalMinimum numeric, UnitRentalIdentifier varchar, ACH boolean, ARTransactionID integer, Balance numeric,
   DebitAccountID integer, CreditAccountID integer, TAcctID integer, ARBasis integer, APBasis integer)
 LANGUAGE sql STABLE AS $$
-  SELECT ua.UnitAccountID, ua.ClientID, ua.AccountNumber, ap_payeename(13, ua.UnitAccountID), a.CostCenterID, cc.CostCenterName,
-    coalesce(u.RentalMinimum, 0), u.UnitID, coalesce(u.RentalMinimum, 0), u.RentalIdentifier, false, a.ARTransactionID, a.Amount,
-    a.DebitAccountID, a.CreditAccountID, a.TAcctID, c.ARBasis, c.APBasis
+  SELECT ua.UnitAccountID, ua.ClientID, ua.AccountNumber, ap_payeename(13, ua.UnitAccountID), cc.CostCenterID, cc.CostCenterName,
+    coalesce(u.RentalMinimum, 0), u.UnitID, coalesce(u.RentalMinimum, 0), u.RentalIdentifier,
+    EXISTS (SELECT 1 FROM ACHDefinitions d WHERE d.UnitAccountID = ua.UnitAccountID AND d.IsActive AND NOT d.IsDeleted),
+    a.ARTransactionID, least(-a.Amount, a.Received - coalesce(x.PaidOut, 0)), a.DebitAccountID, a.CreditAccountID, a.TAcctID, c.ARBasis, c.APBasis
   FROM UnitAccounts ua JOIN Clients c ON c.ClientID = ua.ClientID LEFT JOIN Units u ON u.UnitID = ua.UnitID
-  JOIN ARTransactions a ON a.UnitAccountID = ua.UnitAccountID AND a.PostingDate <= $3 AND NOT a.IsDeleted
-  LEFT JOIN CostCenters cc ON cc.CostCenterID = a.CostCenterID
-  WHERE ua.ClientID = $1 AND (coalesce($2, 0) = 0 OR ua.GroupID = $2)
+  JOIN (SELECT t.*, sum(-t.Amount) OVER (PARTITION BY t.UnitAccountID ORDER BY t.PostingDate, t.ARTransactionID) AS Received FROM ARTransactions t
+        WHERE t.PostingDate <= $3 AND NOT t.IsDeleted AND t.Amount < 0 AND NOT coalesce(t.Refund, false) AND NOT coalesce(t.Reversed, false)
+          AND coalesce(t.ReversalID, 0) = 0) a ON a.UnitAccountID = ua.UnitAccountID
+  LEFT JOIN LATERAL (SELECT sum(r.Amount) AS PaidOut FROM ARTransactions r WHERE r.UnitAccountID = ua.UnitAccountID AND r.Refund AND NOT r.IsDeleted
+    AND NOT coalesce(r.Reversed, false)) x ON true
+  LEFT JOIN CostCenters cc ON cc.CostCenterID = coalesce(nullif(a.CCID, 0), a.CostCenterID)
+  WHERE ua.ClientID = $1 AND (coalesce($2, 0) = 0 OR ua.GroupID = $2) AND a.Received - coalesce(x.PaidOut, 0) > 0
   ORDER BY ua.AccountNumber, ua.UnitAccountID, u.UnitID, a.PostingDate, a.ARTransactionID
 $$;
 
@@ -1467,23 +1485,35 @@ LANGUAGE sql STABLE AS $$
   SELECT * FROM ap_paymentrows(NULL, NULL) p WHERE p.PaymentType = -3 AND p.ClientID > 0 AND NOT p.Printed AND NOT p.Voided
     AND NOT EXISTS (SELECT 1 FROM CDInvoiceItems ci JOIN CDInvoices c ON c.ID = ci.CDInvoiceID WHERE ci.PaymentID = p.PaymentID AND NOT ci.IsDeleted AND NOT c.IsDeleted)
 $$;
--- The pending transfers (OpenItems of frmCDTransferPreview): each payment with its payee's CombinePayments, by client and payee.
+-- The pending transfers (OpenItems of frmCDTransferPreview): each payment with its payee's CombinePayments, by client and payee. Its
+-- AccountID is the disbursing company's account for the association, TransferObject's ClientCDAPGLAccountID, which the transfer
+-- credits (its debit is the disbursing bank account): what the management company owes the associations (ClientID -1, its
+-- liability account, account type 2).
 DROP FUNCTION IF EXISTS LoadPendingCDTransactions();
 DROP FUNCTION IF EXISTS LoadPendingCDTransactionDetails();
 DROP VIEW IF EXISTS APCDTransferRow;
 CREATE VIEW APCDTransferRow AS SELECT p.*, false AS CombinePayments FROM ap_paymentrows(NULL, NULL) p WHERE false;
 CREATE OR REPLACE FUNCTION LoadPendingCDTransactions() RETURNS SETOF APCDTransferRow
-LANGUAGE sql STABLE AS $$
-  SELECT p.*, coalesce(v.CombinePayments, false) FROM cd_pendingpayments() p LEFT JOIN Vendors v ON p.PayeeType = 14 AND v.VendorID = p.PayeeID
-  ORDER BY p.ClientID, p.PayeeID, p.PayeeType, p.PaymentDate, p.PaymentID
-$$;
+LANGUAGE plpgsql STABLE AS $$
+DECLARE r APCDTransferRow;
+BEGIN
+  FOR r IN SELECT p.*, coalesce(v.CombinePayments, false) FROM cd_pendingpayments() p LEFT JOIN Vendors v ON p.PayeeType = 14 AND v.VendorID = p.PayeeID
+    ORDER BY p.ClientID, p.PayeeID, p.PayeeType, p.PaymentDate, p.PaymentID LOOP
+    r.AccountID := (SELECT a.AccountID FROM Accounts a WHERE a.ClientID = -1 AND a.AccountTypeID = 2 AND NOT coalesce(a.IsDeleted, false)
+                    ORDER BY a.AccountNumber, a.AccountID LIMIT 1);
+    RETURN NEXT r;
+  END LOOP;
+END $$;
 -- The transfers made and not yet paid by a disbursing check (CDInvoices; frmCDPayments, frmPostedTransfers): CDInvoiceID, payee, amount,
--- the account PostAndSave credited and its ledger transaction.
+-- the account the disbursing check is drawn on (AccountID: the management company's bank account, ClientID -1 and account type 3, the
+-- one frmCentralDisbursing takes as its bank, the last by name) and the transfer's ledger transaction.
 DROP FUNCTION IF EXISTS LoadPendingCDPayments();
 CREATE OR REPLACE FUNCTION LoadPendingCDPayments() RETURNS TABLE (CDInvoiceID integer, PayeeName varchar, PayeeID integer, PayeeType integer,
   Amount numeric, AccountID integer, GLTransactionID integer, TransferDate timestamp)
 LANGUAGE sql STABLE AS $$
-  SELECT c.ID, ap_payeename(c.PayeeType, c.PayeeID), c.PayeeID, c.PayeeType, c.Amount, c.PaymentGLAccountID, c.GLTransactionID, c.TransferDate
+  SELECT c.ID, ap_payeename(c.PayeeType, c.PayeeID), c.PayeeID, c.PayeeType, c.Amount,
+    (SELECT a.AccountID FROM Accounts a WHERE a.ClientID = -1 AND a.AccountTypeID = 3 AND NOT coalesce(a.IsDeleted, false) ORDER BY a.AccountName DESC, a.AccountID DESC LIMIT 1),
+    c.GLTransactionID, c.TransferDate
   FROM CDInvoices c WHERE NOT c.IsDeleted AND NOT coalesce(c.Paid, false) ORDER BY 2, c.ID
 $$;
 

@@ -47,7 +47,7 @@ namespace System.Data.OleDb
         protected override DbParameter CreateDbParameter() => CreateParameter();
 
         public override int ExecuteNonQuery() => Run(nameof(ExecuteNonQuery), b => b.ExecuteNonQuery(this));
-        public override object ExecuteScalar() => Run(nameof(ExecuteScalar), b => b.ExecuteScalar(this));
+        public override object ExecuteScalar() => Run(nameof(ExecuteScalar), b => OleDbDataReader.HostValue(b.ExecuteScalar(this)));
         public new OleDbDataReader ExecuteReader() => ExecuteReader(CommandBehavior.Default);
         public new OleDbDataReader ExecuteReader(CommandBehavior behavior) =>
             Run(nameof(ExecuteReader), b => new OleDbDataReader(b.ExecuteReader(this, behavior), _connection, behavior, b));
@@ -110,9 +110,11 @@ namespace System.Data.OleDb
         public override string GetDataTypeName(int ordinal) => _inner.GetDataTypeName(ordinal);
         // The data host's tinyint (a System.Byte) is PostgreSQL's one-byte "char" (a procedure hands one over as <value>::"char"): it reads as a byte.
         public override Type GetFieldType(int ordinal) { var t = _inner.GetFieldType(ordinal); return t == typeof(char) ? typeof(byte) : t; }
-        public override object GetValue(int ordinal) => TinyInt(_inner.GetValue(ordinal));
-        public override int GetValues(object[] values) { int n = _inner.GetValues(values); for (int i = 0; i < n; i++) values[i] = TinyInt(values[i]); return n; }
-        private static object TinyInt(object value) => value is char c ? (object)(byte)c : value;
+        public override object GetValue(int ordinal) => HostValue(_inner.GetValue(ordinal));
+        public override int GetValues(object[] values) { int n = _inner.GetValues(values); for (int i = 0; i < n; i++) values[i] = HostValue(values[i]); return n; }
+        // The data host's money (numeric(19,4)) reaches OleDb as a Currency, which .NET hands on as a Decimal without trailing
+        // zeros: 145.0000 reads 145, 210.5000 reads 210.5.
+        internal static object HostValue(object value) => value is char c ? (object)(byte)c : value is decimal d ? d / 1.000000000000000000000000000000000m : value;
         public override bool IsDBNull(int ordinal) => _inner.IsDBNull(ordinal);
         public override bool GetBoolean(int ordinal) => Convert.ToBoolean(_inner.GetValue(ordinal));
         public override byte GetByte(int ordinal) => Convert.ToByte(_inner.GetValue(ordinal));
@@ -120,7 +122,7 @@ namespace System.Data.OleDb
         public override char GetChar(int ordinal) => Convert.ToChar(_inner.GetValue(ordinal));
         public override long GetChars(int ordinal, long dataOffset, char[] buffer, int bufferOffset, int length) => _inner.GetChars(ordinal, dataOffset, buffer, bufferOffset, length);
         public override DateTime GetDateTime(int ordinal) => Convert.ToDateTime(_inner.GetValue(ordinal));
-        public override decimal GetDecimal(int ordinal) => Convert.ToDecimal(_inner.GetValue(ordinal));
+        public override decimal GetDecimal(int ordinal) => Convert.ToDecimal(GetValue(ordinal));
         public override double GetDouble(int ordinal) => Convert.ToDouble(_inner.GetValue(ordinal));
         public override float GetFloat(int ordinal) => Convert.ToSingle(_inner.GetValue(ordinal));
         public override Guid GetGuid(int ordinal) => _inner.GetGuid(ordinal);
