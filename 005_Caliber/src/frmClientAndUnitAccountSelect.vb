@@ -586,8 +586,9 @@ Public Class frmClientAndUnitAccountSelect
                 arSelected = New ArrayList
                 arSelectedUnitAccounts = New ArrayList
                 arSelectedPaymentPlans = New ArrayList
-                ' Record selected clients, Unit accounts and payment plans
-                For Each tnClient As TreeListNode In tvMain.Nodes
+                ' Record selected clients, Unit accounts and payment plans: the tree's top nodes (the
+                ' TreeList's own Nodes; DJTreeView.Nodes lists every node of the tree)
+                For Each tnClient As TreeListNode In DirectCast(tvMain, DevExpress.XtraTreeList.TreeList).Nodes
                     ' A node is recorded only when it and all its ancestors are checked. A checked
                     ' plan under an unchecked unit is left out.
                     If tnClient.Checked Then

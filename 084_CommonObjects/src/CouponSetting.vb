@@ -492,9 +492,10 @@ Public Class CouponSetting
             End If
         Next
 
-        ' Only the measuring panel and its Graphics are released here. The returned bitmap belongs
+        ' The measuring panel and both Graphics are released here. The returned bitmap belongs
         ' to the caller, who must dispose it.
         g.Dispose()
+        b.Dispose()
         p.Dispose()
         GCwrap.Collect()
 
@@ -573,6 +574,7 @@ Public Class CouponSetting
             ' Places the 1818-pixel coupon (2550 - 1818) / 2 + 30 = 396 pixels from the left.
             ' Source and destination rectangles are the same size, so nothing is scaled.
             coupG.DrawImage(newImage, New Rectangle(((resizedImage.Width - newImage.Width) / 2) + 30, 0, newImage.Width, newImage.Height), New Rectangle(0, 0, newImage.Width, newImage.Height), GraphicsUnit.Pixel)
+            coupG.Dispose()
             newImage = resizedImage
         End If
         Dim mstream As MemoryStream = New MemoryStream
