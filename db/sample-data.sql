@@ -324,12 +324,14 @@ INSERT INTO ARTransactions (ClientID, UnitAccountID, TAcctID, PostingCodeID, Pos
   (2, 4, 3, 4, '2026-01-01', 200, 'Monthly Owner Dues', 1007, 0, NULL, 3, 12, 15, 1),
   (2, 5, 3, 4, '2026-01-01', 200, 'Monthly Owner Dues', 1008, 0, NULL, 3, 12, 15, 1),
   (2, 4, 3, 5, '2026-01-08', -200, 'Payment', 1009, 1, '3310', 3, 10, 12, 1);
--- Source 0 (AR); one debit and one credit row of the amount for each transaction.
+-- Source 0 (AR); both associations are cash basis (Clients.ARBasis 0), so as the program posts them
+-- the charges write no GL and each payment one debit (the bank) and one credit (the receivables) row.
 INSERT INTO GeneralLedger (ClientID, TransactionID, AccountID, PostingDate, Source, Debit, Amount, CostCenterID, Description, CreatedBy)
 SELECT a.ClientID, a.GLTransactionID, s.AccountID, a.PostingDate, 0, s.Debit, abs(a.Amount), a.CCID,
        ua.AccountNumber || ' ' || a.Description, 1
 FROM ARTransactions a JOIN UnitAccounts ua ON ua.UnitAccountID = a.UnitAccountID
 CROSS JOIN LATERAL (VALUES (a.DebitAccountID, true), (a.CreditAccountID, false)) s (AccountID, Debit)
+WHERE a.Amount < 0
 ORDER BY a.ARTransactionID, s.Debit DESC;
 
 -- Vendors, the associations they serve (RefType 1: a client), and an open invoice from each
@@ -658,7 +660,7 @@ UPDATE Accounts SET ACHAccount = true, ACHCompanyIDString = '1' || replace(c.EIN
 WHERE c.ClientID = Accounts.ClientID AND Accounts.AccountNumber = '1000';
 INSERT INTO ACHDefinitions (UnitAccountID, Name, ContactID, AccountType, RoutingNumber, AccountNumber, BankName) VALUES
   (3, 'Tom Baker checking', 3, 0, '123000848', '000333444', 'Springfield Savings'),
-  (4, 'Priya Shah checking', 4, 0, '321000021', '000555666', 'Coastal Savings Bank');
+  (4, 'Priya Shah checking', 4, 0, 'LTBU2mLPo9omXIScc4qlzQ==', '5BT7iukyh1Ii+C+Gaf8Yqw==', 'Coastal Savings Bank');
 INSERT INTO ACHPaymentPlans (UnitAccountID, ACHDefinitionID, Name, IsManual, ManualAmount, PaymentPlanType, TAcctID, StartDate)
 SELECT d.UnitAccountID, d.ACHDefinitionID, 'Dues', true, CASE WHEN d.UnitAccountID = 3 THEN 150 ELSE 200 END, 0,
        CASE WHEN d.UnitAccountID = 3 THEN 1 ELSE 3 END, '2026-01-01'

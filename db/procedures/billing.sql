@@ -643,7 +643,9 @@ CREATE OR REPLACE FUNCTION GetPendingCouponQueueObjects()
 RETURNS TABLE (ID integer, ClientID integer, UnitAccountID integer, Client varchar, AccountNumber varchar, OwnerName varchar,
                StartDate timestamp, EndDate timestamp, Amount numeric(19,4))
 LANGUAGE sql AS $$
-  SELECT q.ID, q.ClientID, q.UnitAccountID, c.ClientName::varchar, ua.AccountNumber::varchar, ua.OfficialDeedNames::varchar,
+  SELECT q.ID, q.ClientID, q.UnitAccountID, c.ClientName::varchar, ua.AccountNumber::varchar,
+         COALESCE(NULLIF(ua.OfficialDeedNames, ''), (SELECT string_agg(k.DisplayName, ' & ' ORDER BY k.ContactID) FROM LinkContactToUnitAccount l
+                  JOIN Contacts k ON k.ContactID = l.ContactID WHERE l.UnitAccountID = q.UnitAccountID AND l.IsOwner AND NOT COALESCE(l.IsDeleted, false)))::varchar,
          q.StartDate, q.EndDate, COALESCE(q.Amount, 0)
   FROM CouponQueue q LEFT JOIN Clients c ON c.ClientID = q.ClientID LEFT JOIN UnitAccounts ua ON ua.UnitAccountID = q.UnitAccountID
   WHERE NOT COALESCE(q.IsDeleted, false)
