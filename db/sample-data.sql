@@ -392,9 +392,9 @@ INSERT INTO MultiUnitOwners (ClientID, Name, Description) VALUES (1, 'Carter Fam
 DELETE FROM LinkMultiUnitOwnerToUnitAccount WHERE MUOID = 1;
 INSERT INTO LinkMultiUnitOwnerToUnitAccount (MUOID, UnitAccountID) VALUES (1, 1), (1, 3);
 
--- An ACH draft and its monthly plan for account 2.
+-- An ACH draft and its monthly plan for account 2 (its bank numbers encrypted, as the ACH Definitions form's Save stores them).
 INSERT INTO ACHDefinitions (UnitAccountID, Name, ContactID, AccountType, RoutingNumber, AccountNumber, BankName)
-VALUES (2, 'Ana Silva checking', 2, 0, '123000848', '000111222', 'Springfield Savings');
+VALUES (2, 'Ana Silva checking', 2, 0, 'Vgza4/XoOmb8NxuRuGrk5Q==', 'wNOq+MyH98CuOxnxJvGg5Q==', 'Springfield Savings');
 INSERT INTO ACHPaymentPlans (UnitAccountID, ACHDefinitionID, Name, IsManual, ManualAmount, PaymentPlanType, TAcctID, StartDate)
 VALUES (2, 1, 'Assessments', true, 150, 0, 1, '2026-01-01');
 
@@ -659,7 +659,7 @@ INSERT INTO ClientCouponSettings (ClientID, ClientCouponTypeID, ClientCouponCode
 UPDATE Accounts SET ACHAccount = true, ACHCompanyIDString = '1' || replace(c.EIN, '-', '') FROM Clients c
 WHERE c.ClientID = Accounts.ClientID AND Accounts.AccountNumber = '1000';
 INSERT INTO ACHDefinitions (UnitAccountID, Name, ContactID, AccountType, RoutingNumber, AccountNumber, BankName) VALUES
-  (3, 'Tom Baker checking', 3, 0, '123000848', '000333444', 'Springfield Savings'),
+  (3, 'Tom Baker checking', 3, 0, 'Vgza4/XoOmb8NxuRuGrk5Q==', 'KJQZfoRoveWpg+e713YVQQ==', 'Springfield Savings'),
   (4, 'Priya Shah checking', 4, 0, 'LTBU2mLPo9omXIScc4qlzQ==', '5BT7iukyh1Ii+C+Gaf8Yqw==', 'Coastal Savings Bank');
 INSERT INTO ACHPaymentPlans (UnitAccountID, ACHDefinitionID, Name, IsManual, ManualAmount, PaymentPlanType, TAcctID, StartDate)
 SELECT d.UnitAccountID, d.ACHDefinitionID, 'Dues', true, CASE WHEN d.UnitAccountID = 3 THEN 150 ELSE 200 END, 0,
