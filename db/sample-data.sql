@@ -439,9 +439,10 @@ VALUES (1, 'Cascade Mutual', 'GL-55012', '2027-06-30', true, 1);
 
 -- Sample rows the payments jobs need beyond the common sample book (db/sample-data.sql): the
 -- association's payment posting code takes lockbox payments under a lockbox code, and the bank
--- knows the management company's customer number there. Loading again sets the same values.
+-- knows the management company's customer number there and reads its coupons' scan lines in the classic residential
+-- layout (ScanLineTypes 20). Loading again sets the same values.
 UPDATE PostingCodes SET LockBoxFlag = true, LockboxCode = '0412' WHERE ClientID = 1 AND PostingCode = 'PMT';
-UPDATE Banks SET MgmtCoID = 'LPM-7781' WHERE Name = 'First Community Bank';
+UPDATE Banks SET MgmtCoID = 'LPM-7781', ScanLineType = 20 WHERE Name = 'First Community Bank';
 
 -- Sample rows for the shell group's jobs (the portfolio tree, search, users and settings): the
 -- division's type, Willow Creek HOA placed under the company's division in the tree (Harbor View
