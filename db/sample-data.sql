@@ -326,12 +326,14 @@ INSERT INTO ARTransactions (ClientID, UnitAccountID, TAcctID, PostingCodeID, Pos
   (2, 4, 3, 4, '2026-01-01', 200, 'Monthly Owner Dues', 1007, 0, NULL, 3, 12, 15, 1),
   (2, 5, 3, 4, '2026-01-01', 200, 'Monthly Owner Dues', 1008, 0, NULL, 3, 12, 15, 1),
   (2, 4, 3, 5, '2026-01-08', -200, 'Payment', 1009, 1, '3310', 3, 10, 12, 1);
--- Source 0 (AR); one debit and one credit row of the amount for each transaction.
+-- Source 0 (AR); both associations are cash basis (Clients.ARBasis 0), so as the program posts them
+-- the charges write no GL and each payment one debit (the bank) and one credit (the receivables) row.
 INSERT INTO GeneralLedger (ClientID, TransactionID, AccountID, PostingDate, Source, Debit, Amount, CostCenterID, Description, CreatedBy)
 SELECT a.ClientID, a.GLTransactionID, s.AccountID, a.PostingDate, 0, s.Debit, abs(a.Amount), a.CCID,
        ua.AccountNumber || ' ' || a.Description, 1
 FROM ARTransactions a JOIN UnitAccounts ua ON ua.UnitAccountID = a.UnitAccountID
 CROSS JOIN LATERAL (VALUES (a.DebitAccountID, true), (a.CreditAccountID, false)) s (AccountID, Debit)
+WHERE a.Amount < 0
 ORDER BY a.ARTransactionID, s.Debit DESC;
 
 -- Vendors, the associations they serve (RefType 1: a client), and an open invoice from each
@@ -392,9 +394,9 @@ INSERT INTO MultiUnitOwners (ClientID, Name, Description) VALUES (1, 'Carter Fam
 DELETE FROM LinkMultiUnitOwnerToUnitAccount WHERE MUOID = 1;
 INSERT INTO LinkMultiUnitOwnerToUnitAccount (MUOID, UnitAccountID) VALUES (1, 1), (1, 3);
 
--- An ACH draft and its monthly plan for account 2.
+-- An ACH draft and its monthly plan for account 2 (its bank numbers encrypted, as the ACH Definitions form's Save stores them).
 INSERT INTO ACHDefinitions (UnitAccountID, Name, ContactID, AccountType, RoutingNumber, AccountNumber, BankName)
-VALUES (2, 'Ana Silva checking', 2, 0, '123000848', '000111222', 'Springfield Savings');
+VALUES (2, 'Ana Silva checking', 2, 0, 'Vgza4/XoOmb8NxuRuGrk5Q==', 'wNOq+MyH98CuOxnxJvGg5Q==', 'Springfield Savings');
 INSERT INTO ACHPaymentPlans (UnitAccountID, ACHDefinitionID, Name, IsManual, ManualAmount, PaymentPlanType, TAcctID, StartDate)
 VALUES (2, 1, 'Assessments', true, 150, 0, 1, '2026-01-01');
 
@@ -439,9 +441,10 @@ VALUES (1, 'Cascade Mutual', 'GL-55012', '2027-06-30', true, 1);
 
 -- Sample rows the payments jobs need beyond the common sample book (db/sample-data.sql): the
 -- association's payment posting code takes lockbox payments under a lockbox code, and the bank
--- knows the management company's customer number there. Loading again sets the same values.
+-- knows the management company's customer number there and reads its coupons' scan lines in the classic residential
+-- layout (ScanLineTypes 20). Loading again sets the same values.
 UPDATE PostingCodes SET LockBoxFlag = true, LockboxCode = '0412' WHERE ClientID = 1 AND PostingCode = 'PMT';
-UPDATE Banks SET MgmtCoID = 'LPM-7781' WHERE Name = 'First Community Bank';
+UPDATE Banks SET MgmtCoID = 'LPM-7781', ScanLineType = 20 WHERE Name = 'First Community Bank';
 
 -- Sample rows for the shell group's jobs (the portfolio tree, search, users and settings): the
 -- division's type, Willow Creek HOA placed under the company's division in the tree (Harbor View
@@ -659,8 +662,8 @@ INSERT INTO ClientCouponSettings (ClientID, ClientCouponTypeID, ClientCouponCode
 UPDATE Accounts SET ACHAccount = true, ACHCompanyIDString = '1' || replace(c.EIN, '-', '') FROM Clients c
 WHERE c.ClientID = Accounts.ClientID AND Accounts.AccountNumber = '1000';
 INSERT INTO ACHDefinitions (UnitAccountID, Name, ContactID, AccountType, RoutingNumber, AccountNumber, BankName) VALUES
-  (3, 'Tom Baker checking', 3, 0, '123000848', '000333444', 'Springfield Savings'),
-  (4, 'Priya Shah checking', 4, 0, '321000021', '000555666', 'Coastal Savings Bank');
+  (3, 'Tom Baker checking', 3, 0, 'Vgza4/XoOmb8NxuRuGrk5Q==', 'KJQZfoRoveWpg+e713YVQQ==', 'Springfield Savings'),
+  (4, 'Priya Shah checking', 4, 0, 'LTBU2mLPo9omXIScc4qlzQ==', '5BT7iukyh1Ii+C+Gaf8Yqw==', 'Coastal Savings Bank');
 INSERT INTO ACHPaymentPlans (UnitAccountID, ACHDefinitionID, Name, IsManual, ManualAmount, PaymentPlanType, TAcctID, StartDate)
 SELECT d.UnitAccountID, d.ACHDefinitionID, 'Dues', true, CASE WHEN d.UnitAccountID = 3 THEN 150 ELSE 200 END, 0,
        CASE WHEN d.UnitAccountID = 3 THEN 1 ELSE 3 END, '2026-01-01'
