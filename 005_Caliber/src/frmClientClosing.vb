@@ -1146,6 +1146,9 @@ Public Class frmClientClosing
                             Dim al As ArrayList = CType(ccd.GetMonthArray(AlmeVo.Enums.ClosingTypes.AR), ArrayList)
                             al.Insert(0, New ListItem(frmSelectDate.SelectedDate, frmSelectDate.SelectedDate))
                             CType(mCurrCell, DataGridViewComboBoxCell).DataSource = al
+                            ' The open editing combo takes the same list (its first item, the date picked, selected), so
+                            ' the edit ended below commits that date rather than the one the combo showed before.
+                            CType(e.Control, ComboBox).DataSource = al
                             Dim newDate As Date = frmSelectDate.SelectedDate
                             mCurrCell.ReadOnly = True
                             Dim dgcell As DataGridViewComboBoxCell = row.Cells(closeARChkIndex + 1)
@@ -1168,6 +1171,7 @@ Public Class frmClientClosing
                             Dim al As ArrayList = CType(ccd.GetMonthArray(AlmeVo.Enums.ClosingTypes.AP), ArrayList)
                             al.Insert(0, New ListItem(frmSelectDate.SelectedDate, frmSelectDate.SelectedDate))
                             CType(mCurrCell, DataGridViewComboBoxCell).DataSource = al
+                            CType(e.Control, ComboBox).DataSource = al
                             Dim newDate As Date = frmSelectDate.SelectedDate
                             mCurrCell.ReadOnly = True
                             Dim dgcell As DataGridViewComboBoxCell = row.Cells(closeAPChkIndex + 1)
@@ -1190,6 +1194,7 @@ Public Class frmClientClosing
                             Dim al As ArrayList = CType(ccd.GetMonthArray(AlmeVo.Enums.ClosingTypes.GL), ArrayList)
                             al.Insert(0, New ListItem(frmSelectDate.SelectedDate, frmSelectDate.SelectedDate))
                             CType(mCurrCell, DataGridViewComboBoxCell).DataSource = al
+                            CType(e.Control, ComboBox).DataSource = al
                             Dim newDate As Date = frmSelectDate.SelectedDate
                             mCurrCell.ReadOnly = True
                             Dim dgcell As DataGridViewComboBoxCell = row.Cells(closeGLChkIndex + 1)
