@@ -45,11 +45,12 @@ RETURNS TABLE (GLID integer, TransactionID integer, ClientID integer, AccountID 
 LANGUAGE sql STABLE AS $$ SELECT * FROM LoadGLTransactionsForAccountByStartDate($1, '1899-01-01') $$;
 
 -- The GL viewer's detail pane: every line of one GL transaction.
+DROP FUNCTION IF EXISTS LoadGLTransactionDetails(integer);
 CREATE OR REPLACE FUNCTION LoadGLTransactionDetails(TransactionID integer)
 RETURNS TABLE (GLID integer, TransactionID integer, AccountID integer, AccountNumber varchar, AccountName varchar,
-  CostCenterName varchar, Description varchar, LongDescription text, Debit boolean, Amount numeric, PostingDate timestamp, Source integer)
+  CostCenterID integer, CostCenterName varchar, Description varchar, LongDescription text, Debit boolean, Amount numeric, PostingDate timestamp, Source integer)
 LANGUAGE sql STABLE AS $$
-  SELECT g.GLID, g.TransactionID, g.AccountID, a.AccountNumber, a.AccountName, cc.CostCenterName, g.Description, g.LongDescription,
+  SELECT g.GLID, g.TransactionID, g.AccountID, a.AccountNumber, a.AccountName, g.CostCenterID, cc.CostCenterName, g.Description, g.LongDescription,
     g.Debit, g.Amount, g.PostingDate, g.Source
   FROM GeneralLedger g LEFT JOIN Accounts a ON a.AccountID = g.AccountID
   LEFT JOIN CostCenters cc ON cc.CostCenterID = g.CostCenterID AND g.CostCenterID > 0
@@ -449,11 +450,12 @@ BEGIN
   END IF;
 END $$;
 
--- GL viewer: changes the descriptions of a GL line (or, with GLID 0, of every line of the transaction).
+-- GL viewer: changes the descriptions of one GL line (GLID, with TransactionID 0) or of every line of
+-- the transaction (TransactionID, with GLID 0).
 CREATE OR REPLACE FUNCTION UpdateGLItemDescription(TransactionID integer, GLID integer, Description varchar, LongDescription text, UserID integer) RETURNS void
 LANGUAGE sql AS $$
   UPDATE GeneralLedger g SET Description = $3, LongDescription = $4, LastModified = LOCALTIMESTAMP, ModifiedBy = $5
-  WHERE g.TransactionID = $1 AND ($2 <= 0 OR g.GLID = $2)
+  WHERE (g.TransactionID = $1 AND $2 <= 0) OR g.GLID = $2
 $$;
 
 -- frmReserveAssetManagement: the client's assets with their type's name, the linked GL account

@@ -38,7 +38,7 @@ Public Class GeneralLedgerEntry
         ARPayment = ARProcess + 1
         ARSystem = ARProcess + 2
         Architectural = ARProcess + 3
-        BankTransfer = ARProcess + 4
+        BankTransfer = GL ' the chart of accounts' transfer between two bank accounts: a GL entry
         Manual = ARProcess + 5
         None = ARProcess + 6
         PostFlags = ARProcess + 7
