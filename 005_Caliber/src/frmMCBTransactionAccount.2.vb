@@ -486,7 +486,7 @@ Partial Public Class frmMCBTransactionAccount
             ' index is looked up in mHiddenARTS and then mapped into mAllARTS.
             If tsbShowReversals.Down Then
                 If gvmain.SelectedRowsCount > 0 Then
-                    Dim t As Common_Objects.ARTransaction = mHiddenARTS(gvmain.GetSelectedRows()(0))
+                    Dim t As IMcbTransaction = mHiddenARTS(gvmain.GetSelectedRows()(0))
                     Try
                         selectedIndex = mAllARTS.IndexOf(t)
                     Catch ex As Exception
@@ -497,7 +497,7 @@ Partial Public Class frmMCBTransactionAccount
                 dgMain.DataSource = mAllRowsSource
             Else
                 If gvmain.SelectedRowsCount > 0 Then
-                    Dim t As Common_Objects.ARTransaction = mAllARTS(gvmain.GetSelectedRows()(0))
+                    Dim t As IMcbTransaction = mAllARTS(gvmain.GetSelectedRows()(0))
                     Try
                         selectedIndex = mHiddenARTS.IndexOf(t)
                     Catch ex As Exception
