@@ -313,8 +313,13 @@ Partial Public Class frmTemplatesCE
 
         If State = ObjectStates.New Then
             ' A template of a usage that no template had yet found no category node (the tree lists the usages that
-            ' have templates): now that it is saved, the tree is listed again with its category, and its node found there.
-            If node Is Nothing Then LoadTemplateTypes() : tvMain.ExpandAll() : node = tvMain.GetNodeList().Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().First(Function(n) Equals(n.Tag, curTemplate.TemplateID))
+            ' have templates): now that it is saved, the tree is listed again with its category, and its node found there
+            ' (under a category: a category's own Tag is its usage number, which a template's ID can equal).
+            If node Is Nothing Then
+                LoadTemplateTypes()
+                tvMain.ExpandAll()
+                node = tvMain.GetNodeList().Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().First(Function(n) n.ParentNode IsNot mHomeNodeMain AndAlso Equals(n.Tag, curTemplate.TemplateID))
+            End If
             ' A new node gets its Template tag only after a successful save.
             node.Tag = curTemplate
             curNode = node

@@ -4729,8 +4729,8 @@ Public Class Enums
         MaintenanceCompany
         EscrowDocuments
         ReportCoverSheet
-        ' Names the Common_Objects files use that no member above stands for.
-        Move
+        ' The name Template.GetUsage (Common_Objects) reads the usage's highest bit (128) under.
+        Move = ReportCoverSheet
         ' The report group form (089) loads the templates of every usage.
         All = -1
         ' Names the 005 (Caliber) files use.

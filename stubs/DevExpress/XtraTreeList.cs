@@ -345,7 +345,8 @@ namespace DevExpress.XtraTreeList
         public TreeListNode AppendNode(object nodeData, TreeListNode parentNode) => (parentNode == null ? Nodes : parentNode.Nodes).Add(nodeData);
         public TreeListNode AppendNode(object nodeData, TreeListNode parentNode, object tag) { var n = AppendNode(nodeData, parentNode); n.Tag = tag; return n; }
         public void DeleteNode(TreeListNode node) => node?.owner?.Remove(node);
-        public void ClearNodes() => Nodes.Clear();
+        /// <summary>Removes every node; the nodes added next are numbered from 0 again.</summary>
+        public void ClearNodes() { Nodes.Clear(); nextId = 0; }
         public TreeListNode FindNodeByID(int id) => GetNodeList().Cast<TreeListNode>().FirstOrDefault(n => n.Id == id);
         public TreeListNode FindNodeByFieldValue(string field, object value) => GetNodeList().Cast<TreeListNode>().FirstOrDefault(n => Equals(n.GetValue(field)
             ?? (n.Data != null && !(n.Data is System.Data.DataRow) ? System.ComponentModel.TypeDescriptor.GetProperties(n.Data)[field]?.GetValue(n.Data) : null), value));

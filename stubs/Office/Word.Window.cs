@@ -37,6 +37,9 @@ namespace Microsoft.Office.Interop.Word
                 editor = new RichTextBox { Name = "Text", Dock = DockStyle.Fill, ReadOnly = content.Length > 0 && !s.StartsWith(@"{\rtf") };
                 if (s.StartsWith(@"{\rtf")) editor.Rtf = s; else editor.Text = content.Length > 0 ? s : Text.ToString();
                 editor.TextChanged += (o, e) => Saved = false;
+                // Word is a program of its own: a click in its window gives it the keyboard, also while a window of the
+                // program stays in front of it (the View/Edit dialog).
+                editor.MouseDown += (o, e) => { window.Activate(); editor.Focus(); };
                 window = new DocumentWindow { Text = Application.Caption + " - " + Path.GetFileName(FullName), Width = 800, Height = 600 };
                 window.Controls.Add(editor);
                 window.FormClosing += (o, e) => { if (e.CloseReason != CloseReason.UserClosing || window == null) return; Save(WdSaveOptions.wdSaveChanges); window = null; owner.Remove(this); };
