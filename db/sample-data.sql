@@ -646,7 +646,7 @@ SELECT InvoiceID, '2026-02-01', 'February grounds maintenance', 1, 300, 300, 8, 
 -- sources above name its cn the contact, u its home, ua its account).
 INSERT INTO ClientDetails (ClientID) SELECT c.ClientID FROM Clients c WHERE NOT EXISTS (SELECT 1 FROM ClientDetails d WHERE d.ClientID = c.ClientID);
 
--- Receivables and billing (issue 32): coupon settings of both associations (frmRunCoupons, statements); the operating cash
+-- Receivables and billing: coupon settings of both associations (frmRunCoupons, statements); the operating cash
 -- accounts draft homeowner ACH and Tom Baker (WCH-0003) and Priya Shah (HVR-0101) draft by ACH as Ana Silva does; the
 -- lockbox import type's destination columns and a lockbox import definition of First Community Bank (a text file of
 -- comma-separated lines: account number, amount, check number, date); a delinquency process with two stages and their late fees, and an interest process, for Willow Creek HOA.
@@ -718,7 +718,7 @@ INSERT INTO LinkClientPCtoDelinquencyFeeType (FeeTypeID, ClientID, PostingCodeID
 INSERT INTO InterestProcesses (ClientID, ProcessName, ProcessDescription, PostingCodeID, LateDayCount, Percentage, Interval, CostCenterOption, CostCenterID, CreatedBy)
 VALUES (1, 'Past-due interest', '18% a year on assessments 30 days late', 2, 30, 18, 2, 0, 1, 1);
 INSERT INTO InterestProcess_PostingCodes (InterestProcessID, PostingCodeID) SELECT p.ProcessID, 1 FROM InterestProcesses p WHERE p.ProcessName = 'Past-due interest';
--- Work queues and their reports (issue 31, dashboards and work queues): maintenance statuses, a recurring work order
+-- Work queues and their reports: maintenance statuses, a recurring work order
 -- category, two work orders of Willow Creek HOA (memorized, recurring) assigned to the maintenance company's
 -- employees, notes on the association, a home and a work order, and policies of a vendor and an association.
 INSERT INTO ProblemStatuses (Status, BaseType) VALUES ('Open', 0), ('Waiting on Vendor', 0), ('Completed', 1);
@@ -743,7 +743,7 @@ DO $$ BEGIN PERFORM setval(pg_get_serial_sequence('IntegrationPartners', 'integr
 -- Remit Funds to Rental Owners (frmRemitFundsForRentalOwners, by division): Harbor View Rentals stands at the top of the
 -- tree (ParentID 0), so it is in no division, as the remit form's clients with no division are told (DivisionID 0).
 UPDATE Clients SET DivisionID = 0 WHERE ClientID = 2 AND ParentID = 0;
--- Payables (issue 32, points 1-8): beside GL-1002, an approved invoice of Harbor View Rentals ready to pay by check from
+-- Payables: beside GL-1002, an approved invoice of Harbor View Rentals ready to pay by check from
 -- its operating cash (account 10), with its line; loading again leaves one.
 INSERT INTO Invoices (ClientID, PayeeType, PayeeID, InvoiceNumber, InvoiceDate, DueDate, PostingDate, Amount, APGLAccountID, PaymentTypeID,
                       PaymentGLAccountID, PaymentCCID, Received, ReceivedDate, APApproved, APApprovedDate, ReadyToPay, ReadyToPayDate, CreatedBy)
@@ -787,7 +787,7 @@ SELECT i.MailingMatrixID, 2, 2, false, true FROM MailingMatrixItems i
 WHERE i.Correspondence = 'Remittance Advice' AND NOT EXISTS (SELECT 1 FROM MailingMatrixSettings s WHERE s.MailingMatrixID = i.MailingMatrixID AND s.UserType = 2 AND s.RefID = 2);
 -- Positive pay: First Community Bank takes the program's own file layout (PPOutputType 4, CaliberDefault).
 UPDATE Banks SET PPOutputType = 4 WHERE Name = 'First Community Bank';
--- Ledger jobs of issue 32 (9-13). Batch viewer and batch numbers: the kinds of batches the program opens (the batch types its
+-- Ledger jobs. Batch viewer and batch numbers: the kinds of batches the program opens (the batch types its
 -- GetNextBatchID calls send, under the names the batch viewer knows), and the January batches of the sample book with their transactions: Willow Creek's and
 -- Harbor View's billing and Willow Creek's payments. Loading it again first empties the tables it fills.
 TRUNCATE BatchTypes, Batch RESTART IDENTITY;
@@ -883,7 +883,7 @@ INSERT INTO Deposits (ClientID, BankAccountID, AccountID, UserID, IsOpen, OpenDa
 INSERT INTO DepositItems (DepositID, Amount, Payer, CheckNumber, CreatedBy)
 SELECT d.DepositID, a, n, c, 1 FROM Deposits d, (VALUES (250, 'Ana Silva', '1041'), (180, 'Tom Reed', '2208')) x(a, n, c)
 WHERE d.ClientID = 1 AND d.IsOpen;
--- Shell and admin (issue 31): the categories of the version's changes and two changes of each; where the
+-- Shell and admin: the categories of the version's changes and two changes of each; where the
 -- user roles' tree files the role properties; three letter templates (Usage: the bits of their usages);
 -- the languages homeowners may prefer; two web portal payment providers; a second user beside the manager in the Users
 -- list (which leaves out employee 2, the program's own administrator).
@@ -952,7 +952,7 @@ WHERE NOT EXISTS (SELECT 1 FROM AppliedPaymentsAP ap WHERE ap.InvoiceID = i.Invo
 UPDATE Clients c SET FirstSignerID = 1, FirstSignerType = 0, SecondSignerID = cc.ClientContactID, SecondSignerType = 1
 FROM ClientContacts cc WHERE c.ClientID = 1 AND cc.ClientID = 1 AND cc.Name = 'Linda Park';
 
--- Lockbox import (issue 32, point 18): each payment of a lockbox file carries the lockbox code its coupon's scan line
+-- Lockbox import: each payment of a lockbox file carries the lockbox code its coupon's scan line
 -- prints before the account number; the import finds the payment posting code by it (PostingCodes.LockBoxCode, the
 -- association's PMT '0412'), and so its association. First Community Bank's lines become: lockbox code, account
 -- number, amount, check number, date. The lockbox report and the did-not-process list read the shown account number
@@ -972,15 +972,15 @@ UPDATE ImportDefinitions SET DefinitionBlob = convert_to(replace(replace(replace
   '<SourceColName>Data</SourceColName><DestColName>PostingCode</DestColName></Transform></Transforms></Column>'), 'UTF8')
 WHERE DefinitionName = 'First Community Bank Lockbox';
 
--- Coupons and statements (issue 32, points 16-17, helper h3): the link a coupon's QR code opens (QRGenerator's
+-- Coupons and statements: the link a coupon's QR code opens (QRGenerator's
 -- DefaultQRCodeURL: {0} the management company's customer id, {1} the campaign).
 INSERT INTO Settings (SettingName, SettingValue) VALUES ('DefaultQRCodeURL', 'https://pay.example/{0}/{1}');
--- Lockbox (issue 32, point 18, helper h3): Tom Baker's late fee is charged in the ledger of the assessment it is late on
+-- Lockbox: Tom Baker's late fee is charged in the ledger of the assessment it is late on
 -- (Assessments), as the delinquency run charges its fees (in the late charge's transaction account); a payment applies
 -- only to charges of its own ledger, and the lockbox posts into the association's default one, so a 175.00 check pays both.
 UPDATE ARTransactions a SET TAcctID = 1 FROM UnitAccounts ua
 WHERE ua.UnitAccountID = a.UnitAccountID AND ua.AccountNumber = 'WCH-0003' AND a.Description = 'Late Fee' AND a.TAcctID = 2;
--- Outgoing ACH (issue 32, point 19, helper h3): both vendors are paid by ACH, their bank details kept as the vendor's Save
+-- Outgoing ACH: both vendors are paid by ACH, their bank details kept as the vendor's Save
 -- keeps them (ENCRYPT64 of routing 123000848, accounts 000777111 and 000777222), and each association owes one such
 -- payment from its operating cash at First Community Bank, in no ACH file yet.
 UPDATE Vendors SET ACHActive = true, ACHBankName = 'Springfield Savings', ACHRoutingNumber = 'Vgza4/XoOmb8NxuRuGrk5Q==',
@@ -990,7 +990,7 @@ SELECT a.ClientID, a.AccountID, (SELECT min(k.CostCenterID) FROM CostCenters k W
        '2026-03-02', x.Memo, 1
 FROM (VALUES ('GREEN', 1, 450.00, 'March grounds maintenance'), ('SPARK', 2, 275.00, 'Lobby lighting repair')) AS x(Code, ClientID, Amount, Memo)
 JOIN Vendors v ON v.VendorCode = x.Code JOIN Accounts a ON a.ClientID = x.ClientID AND a.AccountName = 'Operating Cash';
--- Issue 31, left points (helper h2). Maintenance-company employees (frmMaintenanceCompany, LoadMaintenanceCompanyEmployees,
+-- Maintenance-company employees (frmMaintenanceCompany, LoadMaintenanceCompanyEmployees,
 -- the Work Log): Greenway Landscaping works as the maintenance company's crew, with two staff at an hourly rate, each
 -- assigned one of the memorized work orders. The client contact report's End Date: Linda Park sits on the board until
 -- 1/31/2027 and on the architectural committee until 6/30/2027. Owner Accounts > Send Letter: the Welcome Letter's document, and
@@ -1027,12 +1027,12 @@ INSERT INTO ArcProcessTypeLinks (ProcessID, TypeID) SELECT p.ProcessID, t.ID FRO
 WHERE p.ProcessName = 'Architectural review' AND t.ArchitecturalType = 'Fence';
 UPDATE Contacts c SET Address1 = u.Address1, City = u.City, State = u.State, ZipCode = u.ZipCode
 FROM Units u WHERE u.Address1 = CASE c.DisplayName WHEN 'James Carter' THEN '12 Willow Ln' WHEN 'Ana Silva' THEN '14 Willow Ln' END;
--- Check of issue 32 (h8): the administrator Maria Lopez works in every association (All Data), so the pickers that offer
+-- The administrator Maria Lopez works in every association (All Data), so the pickers that offer
 -- the user's associations (udfGetAssignedClients: the interest run's client selection, the alert engine) list them.
 UPDATE Employees SET AllData = true WHERE Email = 'maria.lopez@example.com';
 -- Willow Creek HOA's checks carry its two signers' signatures (Clients.SigCount), so its accounting setup offers them.
 UPDATE Clients SET SigCount = 2 WHERE ClientCode = 'WCH';
--- Corporate billing run (issue 32, point 13): the management company as the vendor its associations pay, the
+-- Corporate billing run: the management company as the vendor its associations pay, the
 -- corporate accounting payee (CorporateAccountingPayee) that the run bills through.
 INSERT INTO Vendors (CompanyName, VendorCode, Address1, City, State, Zip, Country, Phone, Email, PrimaryContactName, CorporateAccountingPayee)
 VALUES ('Lakeside Property Management', 'LPM', '100 Harbor Way', 'Springfield', 'OR', '97477', 'USA', '555-0100', 'billing@lakeside.example.com',
@@ -1042,15 +1042,15 @@ INSERT INTO Accounts (ClientID, AccountNumber, AccountName, AccountTypeID, Displ
 SELECT c.ClientID, '5300', 'Management Fees', 5, 10, false, 0, false, 0, 1 FROM Clients c WHERE c.ClientCode IN ('WCH', 'HVR');
 UPDATE MCBBillingItems i SET GLAccountID = a.AccountID FROM Accounts a
 WHERE a.ClientID = i.ClientID AND a.AccountNumber = '5300' AND i.Name = 'Monthly management fee';
--- Corporate transaction account (issue 32, point 13, helper h11): an entry of Harbor View Rentals' corporate transaction
+-- Corporate transaction account: an entry of Harbor View Rentals' corporate transaction
 -- account posted to the client AP takes the association's billing item of the entry's posting code (ApPostingCodeId: the
 -- corporate client's MGMT) and bills the corporate accounting payee (the management company as a vendor, above).
 UPDATE MCBBillingItems i SET ApPostingCodeId = p.PostingCodeID FROM PostingCodes p JOIN Clients c ON c.ClientID = p.ClientID
 WHERE c.ClientCode = 'LPM' AND p.PostingCode = 'MGMT' AND i.Name = 'Monthly management fee';
--- Owner account's Web Access page (issue 32, helper h15): a final notice bars the owner's web login, so Tom Baker's
+-- Owner account's Web Access page: a final notice bars the owner's web login, so Tom Baker's
 -- account (WCH-0003, at that stage) shows web login not authorized.
 UPDATE DelinquencyStages SET DoNotAllowWebLogin = true WHERE StageCode = 'FIN';
--- Ledger jobs (issue 43, helper h43): the Bank type stands for bank accounts (IsBankLink: New Account's Bank Information),
+-- Ledger jobs: the Bank type stands for bank accounts (IsBankLink: New Account's Bank Information),
 -- and Willow Creek HOA has a second account at the bank of its operating cash, 1020 Money Market at First Community Bank,
 -- made as the chart of accounts' New Account saves one (SaveAccount), so a bank transfer from 1000 has a destination.
 UPDATE AccountTypes SET IsBankLink = true WHERE AccountType = 'Bank';
@@ -1059,7 +1059,7 @@ DO $$ BEGIN
                       false, false, NULL, false, false, false, NULL, false, 0, 1)
   FROM Clients c, Banks b WHERE c.ClientCode = 'WCH' AND b.Name = 'First Community Bank';
 END $$;
--- Letters of the work queues (issue 44, points 5 and 8, helper h42): the sample letter templates hold their documents, the
+-- Letters of the work queues: the sample letter templates hold their documents, the
 -- RTF as the Templates editor saves it (FileName the template's name); the courtesy letter stages send the fence violation
 -- notice (with no fine: 0.00, as Master Notification Processes saves it), and the architectural review's committee steps
 -- (Send Template) the architectural review letter.

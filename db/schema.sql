@@ -2562,7 +2562,8 @@ CREATE TABLE IF NOT EXISTS ScheduleItemParams (
   ParamValue text,
   ParamValue2 text,
   ParentID integer,
-  IsDeleted boolean NOT NULL DEFAULT false
+  IsDeleted boolean NOT NULL DEFAULT false,
+  ItemID integer GENERATED ALWAYS AS (ID) STORED  -- the parameter row's own key, as the bank integration form reads it
 );
 
 CREATE TABLE IF NOT EXISTS ScheduleItems (
@@ -2575,7 +2576,8 @@ CREATE TABLE IF NOT EXISTS ScheduleItems (
   ProcessThisTask boolean,
   SchedTime timestamp,
   IsDeleted boolean NOT NULL DEFAULT false,
-  LastRun timestamp
+  LastRun timestamp,
+  Inactive boolean NOT NULL DEFAULT false
 );
 
 CREATE TABLE IF NOT EXISTS SystemRentalFeeTypes (

@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports Xunit
 
-' Homeowner ACH (issue 48): a home's bank account, entered on its ACH Definition form (ACH Definitions > Edit > Save),
+' Homeowner ACH: a home's bank account, entered on its ACH Definition form (ACH Definitions > Edit > Save),
 ' is stored as the program writes it (encrypted) and read back by the definitions' loader, which the NACHA file uses.
 Public Class AchDefinitionTests
     Implements IClassFixture(Of LocalDatabase)
@@ -16,9 +16,7 @@ Public Class AchDefinitionTests
     End Sub
 
     Private Function Definition(unitAccountID As Integer) As Common_Objects.ACHDefinition
-        Dim ds As New DataSet, er As String = ""
-        Assert.True(mDB.Data.SelectFill("EXEC LoadACHDefinitions " & unitAccountID, "ACH", ds, er), er)
-        Return New Common_Objects.ACHDefinition(ds.Tables("ACH").Rows(0))
+        Return New Common_Objects.ACHDefinition(mDB.Read("EXEC LoadACHDefinitions ?", unitAccountID).Rows(0))
     End Function
 
     ' WCH-0003 (account 3): Tom Baker's checking account, routing 123000848, account 000333444.

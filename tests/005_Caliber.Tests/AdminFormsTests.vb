@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' The shell and admin jobs of issue 31, each through the form the main window opens for it, on the
+' The shell and admin jobs, each through the form the main window opens for it, on the
 ' sample book, where the program stands after the login and the edition check.
 Public Class AdminFormsTests
     Implements IClassFixture(Of LocalDatabase)
@@ -19,23 +19,6 @@ Public Class AdminFormsTests
         Assert.True(mDB.Data.Login(er), er)
         Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
-    End Sub
-
-    ' A form's control or private field (of its class or a base class), by name.
-    Private Shared Function Member(owner As Object, name As String) As Object
-        Dim t As Type = owner.GetType()
-        Do Until t Is Nothing
-            Dim f As FieldInfo = t.GetField(name, Any Or BindingFlags.DeclaredOnly)
-            If f IsNot Nothing Then Return f.GetValue(owner)
-            Dim p As PropertyInfo = t.GetProperty(name, Any Or BindingFlags.DeclaredOnly)
-            If p IsNot Nothing Then Return p.GetValue(owner)
-            t = t.BaseType
-        Loop
-        Throw New MissingFieldException(owner.GetType().Name, name)
-    End Function
-
-    Private Shared Sub Invoke(target As Object, name As String, ParamArray args As Object())
-        target.GetType().GetMethod(name, Any).Invoke(target, args)
     End Sub
 
     ' A timer on the UI thread (it ticks in a dialog's loop too) that answers each message box.
@@ -79,7 +62,7 @@ Public Class AdminFormsTests
                         Member(f, "chkEverywhere").Checked = True
                         Member(f, "cboSearch").Text = "Account Number"
                         Member(f, "txtSearch").Text = "WCH"
-                        Invoke(f, "btnSearch_Click", Nothing, EventArgs.Empty)
+                        Click(f, "btnSearch")
                         ' The search runs on the toolbox's worker, which leaves what it found in ds. (Under Mono a
                         ' worker reports its completion only to the first UI thread of the process.)
                         Dim until As Date = Now.AddSeconds(30)
@@ -114,12 +97,12 @@ Public Class AdminFormsTests
         Sta.Run(Sub()
                     Using f As New Caliber.frmAPIConfig()
                         f.Show()
-                        Invoke(f, "tsbNew_ItemClick", Nothing, Nothing)
+                        Click(f, "tsbNew")
                         Member(f, "txtAPIUser").Text = "Portal Sync"
                         Member(f, "txtAPICode").Text = "PSYNC1"
                         Member(f, "chkActive").Checked = True
                         Member(f, "rPassThruSecurity").Checked = True
-                        Invoke(f, "btnSave_Click", Nothing, EventArgs.Empty)
+                        Click(f, "btnSave")
                         Dim row = CType(Member(f, "dgMain"), DataGridView).Rows.Cast(Of DataGridViewRow)().Single(Function(r) CStr(r.Cells(0).Value) = "Portal Sync")
                         Assert.Equal("ü", CStr(row.Cells(2).Value))
                     End Using
@@ -178,14 +161,14 @@ Public Class AdminFormsTests
                         f.LoadForm()
                         f.Show()
                         Assert.Equal({"Hill, Grace", "Lopez, Maria"}, Users(f))
-                        Invoke(f, "tsbNew_ItemClick", Nothing, Nothing)
+                        Click(f, "tsbNew")
                         Member(f, "txtFirstName").Text = "Paul"
                         Member(f, "txtLastName").Text = "Young"
                         Member(f, "txtUserName").Text = "pyoung"
                         Member(f, "txtPassword").Text = "Secret#2026a"
                         Dim roles = Member(f, "cboRoles")
                         roles.SelectedItem = CType(roles.Items, IEnumerable).Cast(Of Object)().Single(Function(i) i.ToString() = "Community Manager")
-                        Invoke(f, "tsbSave_ItemClick", Nothing, Nothing)
+                        Click(f, "tsbSave")
                     End Using
                     Using f As New Caliber.frmUsers()
                         f.LoadForm()
@@ -202,7 +185,7 @@ Public Class AdminFormsTests
                     Using closer As Timer = CloseDialogsAsTheyCome(), f As New Caliber.frmManagementCompanySettings()
                         f.Show()
                         Member(f, "txtPhone").Text = "555-0199"
-                        Invoke(f, "btnSave_Click", Nothing, EventArgs.Empty)
+                        Click(f, "btnSave")
                     End Using
                     Assert.Equal("555-0199", New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr).Phone)
                     Assert.Equal("Lakeside Property Management", Common_Objects.CommonFunctions.GetMgmtCoSetting(mDB.Data).Name)

@@ -2,8 +2,8 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Issue 46's sweep of the added alert parameter and frequency names: a job that took the wrong branch
-' while an added name had a value of its own, through the program's own forms and classes on the sample book.
+' Alert subscriptions with their parameters and a rental owner fee by its frequency, through the program's own
+' forms and classes on the sample book.
 Public Class AlertSubscriptionAndOwnerFeeTests
     Implements IClassFixture(Of LocalDatabase)
 
@@ -15,18 +15,6 @@ Public Class AlertSubscriptionAndOwnerFeeTests
         Common_Objects.Globals.DT = mDB.Data
         SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "Welcome1")
     End Sub
-
-    Private Shared Function Member(o As Object, name As String) As Object
-        Dim t As Type = o.GetType()
-        Do Until t Is Nothing
-            Dim f = t.GetField(name, Any Or BindingFlags.DeclaredOnly)
-            If f IsNot Nothing Then Return f.GetValue(o)
-            Dim p = t.GetProperty(name, Any Or BindingFlags.DeclaredOnly)
-            If p IsNot Nothing Then Return p.GetValue(o)
-            t = t.BaseType
-        Loop
-        Return Nothing
-    End Function
 
     ' A Client Contact term expiration alert made in Create Alert with 45 days lists its days in the
     ' alert subscriptions ("NumberOfDays : 45"): the days are stored as AlertParameterTypes.None, which

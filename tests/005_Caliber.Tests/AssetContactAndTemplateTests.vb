@@ -2,8 +2,8 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Issue 46 sweep (asset, contact and template enums): jobs whose added enum names had numbers of their
-' own where the program means an existing member, each through the form the user's click opens.
+' Asset types, client contacts, template assignment and the client coupon run, each through the form the
+' user's click opens.
 Public Class AssetContactAndTemplateTests
     Implements IClassFixture(Of LocalDatabase)
 

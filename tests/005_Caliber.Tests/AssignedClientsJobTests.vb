@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports Xunit
 
-' The association lists of the user (issue 31: LoadAssignedClients), through the program's own forms.
+' The association lists of the user (LoadAssignedClients), through the program's own forms.
 Public Class AssignedClientsJobTests
     Implements IClassFixture(Of LocalDatabase)
 

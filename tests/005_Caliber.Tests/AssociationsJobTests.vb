@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' The association jobs (issue 19) on the local database: association setup, groups, homes and
+' The association jobs on the local database: association setup, groups, homes and
 ' owners, rental applicants, contacts, vehicles, passes/badges/keys and insurance, each through
 ' the form the program opens for it, behind the edition check (the session set up as after the
 ' login, on the sample association 1 'Willow Creek HOA').
@@ -24,21 +24,6 @@ Public Class AssociationsJobTests
     Private Sub Exec(sql As String)
         Dim er As String = ""
         Assert.True(mDB.Data.ExecuteSQL(sql, er), er)
-    End Sub
-
-    Private Shared Function Member(o As Object, name As String) As Object
-        Dim t As Type = o.GetType()
-        Do
-            Dim f As FieldInfo = t.GetField(name, Any)
-            If f IsNot Nothing Then Return f.GetValue(o)
-            Dim p As PropertyInfo = t.GetProperty(name, Any)
-            If p IsNot Nothing Then Return p.GetValue(o)
-            t = t.BaseType
-        Loop
-    End Function
-
-    Private Shared Sub Invoke(o As Object, name As String, ParamArray args As Object())
-        o.GetType().GetMethod(name, Any).Invoke(o, args)
     End Sub
 
     ' The first cell of each row of a grid the program fills with CreateCells.

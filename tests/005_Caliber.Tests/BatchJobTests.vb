@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports Xunit
 
-' Batches (issue 32, ledger 9-10): the batch number a posting takes, and the batch viewer's list on opening.
+' Batches: the batch number a posting takes, and the batch viewer's list on opening.
 Public Class BatchJobTests
     Implements IClassFixture(Of LocalDatabase)
 

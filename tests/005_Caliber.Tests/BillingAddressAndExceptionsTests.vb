@@ -2,8 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Issue 46's sweep of added enum names (a client's billing address choice, account exceptions,
-' delinquency statements): each job through the program's own forms on the sample book, behind the
+' A client's billing address choice, account exceptions and delinquency statements: each job through the program's own forms on the sample book, behind the
 ' edition check.
 Public Class BillingAddressAndExceptionsTests
     Implements IClassFixture(Of LocalDatabase)
@@ -28,33 +27,6 @@ Public Class BillingAddressAndExceptionsTests
         Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(Caliber.Globals.gCore.GetObjectFromIDFull(DataCore.Core.MainObjectTypes.Client, 1))
     End Sub
 
-    Private Shared Function Member(o As Object, name As String) As Object
-        Dim t As Type = o.GetType()
-        Do Until t Is Nothing
-            Dim f = t.GetField(name, Any Or BindingFlags.DeclaredOnly)
-            If f IsNot Nothing Then Return f.GetValue(o)
-            Dim p = t.GetProperty(name, Any Or BindingFlags.DeclaredOnly)
-            If p IsNot Nothing Then Return p.GetValue(o)
-            t = t.BaseType
-        Loop
-        Return Nothing
-    End Function
-
-    Private Shared Sub Invoke(o As Object, name As String, ParamArray args As Object())
-        o.GetType().GetMethod(name, Any).Invoke(o, args)
-    End Sub
-
-    ' A timer on the UI thread that hands each modal dialog up to the answer given for its type.
-    Private Shared Function Answer(reply As Action(Of Form)) As Timer
-        Dim t As New Timer With {.Interval = 200, .Enabled = True}
-        AddHandler t.Tick, Sub()
-                               For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Visible AndAlso d.Modal).ToArray()
-                                   reply(f)
-                               Next
-                           End Sub
-        Return t
-    End Function
-
     ' Client Info > Billing Address: "Same as Official Address" and "Same as Management Company
     ' Address", saved, are the choices the form shows when it opens again.
     <Fact>
@@ -64,7 +36,7 @@ Public Class BillingAddressAndExceptionsTests
                         Using f As New Caliber.frmChangeClientDetailsInfo(Caliber.Globals.gCore.CurrentClientFull)
                             f.Show()
                             CType(Member(f, "rdoAddressTypes"), DevExpress.XtraEditors.RadioGroup).SelectedIndex = choice
-                            Invoke(f, "btnSave_Click", Nothing, EventArgs.Empty)
+                            Click(f, "btnSave")
                         End Using
                         Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(Caliber.Globals.gCore.GetObjectFromIDFull(DataCore.Core.MainObjectTypes.Client, 1))
                         Using f As New Caliber.frmChangeClientDetailsInfo(Caliber.Globals.gCore.CurrentClientFull)
@@ -88,15 +60,15 @@ Public Class BillingAddressAndExceptionsTests
                                                    opened.Add(d.GetType())
                                                    If TypeOf d Is SharedObjects.FrmSelectFromDropDown1 Then
                                                        Member(d, "cmbItems").SelectedIndex = kind
-                                                       Invoke(d, "btnSelect_Click", Nothing, EventArgs.Empty)
+                                                       Click(d, "btnSelect")
                                                    ElseIf opened.Count = 2 AndAlso TypeOf d Is Caliber.frmLateFeeException Then
                                                        Member(d, "txtReason").Text = "Payment plan"
                                                        Member(d, "chkDelinquency").Checked = True
-                                                       Invoke(d, "btnSave_Click", Nothing, EventArgs.Empty)
+                                                       Click(d, "btnSave")
                                                    ElseIf opened.Count = 2 AndAlso TypeOf d Is Common_Objects.frmBillingException Then
                                                        Member(d, "txtReason").Text = "Billing on hold"
                                                        Member(d, "chkAll").Checked = True
-                                                       Invoke(d, "btnSave_Click", Nothing, EventArgs.Empty)
+                                                       Click(d, "btnSave")
                                                    Else
                                                        d.Close()
                                                    End If
@@ -104,10 +76,10 @@ Public Class BillingAddressAndExceptionsTests
                             host.Controls.Add(uc)
                             host.Show()
                             uc.LoadControl(New List(Of Common_Objects.AccountException), 1, False)
-                            Invoke(uc, "tsbNew_ItemClick", Nothing, Nothing)
+                            Click(uc, "tsbNew")
                             Assert.Equal(1, uc.Exceptions.Count)
                             CType(Member(uc, "gvMain"), DevExpress.XtraGrid.Views.Grid.GridView).FocusedRowHandle = 0
-                            Invoke(uc, "tsbEdit_ItemClick", Nothing, Nothing)
+                            Click(uc, "tsbEdit")
                         End Using
                         Assert.Equal(3, opened.Count)
                         Assert.Equal(opened(1), opened(2))

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Receivables jobs of issue 48 on the sample book, through the program's own forms and classes, behind the
+' Receivables jobs on the sample book, through the program's own forms and classes, behind the
 ' edition check: association 1 'Willow Creek HOA' (homes WCH-0001..0003, accounts 1-3; WCH-0001 has paid what it owes).
 Public Class BillingEntryAndDelinquencyTests
     Implements IClassFixture(Of LocalDatabase)

@@ -2,9 +2,9 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Issue 46 sweep (PaymentTypes, InvoiceStatuses, GLSources): jobs that took the wrong branch while an
-' added enum name stood where the program means an existing member, or a list read by position in
-' the enum's names, through the program's own forms on the sample book.
+' Jobs that rest on payment types, invoice statuses and GL sources: billing import options, the invoice viewer's
+' statuses, the GL viewer's edit and reverse and the journal entry batch, through the program's own forms on the
+' sample book.
 Public Class BillingImportAndGLEntryTests
     Implements IClassFixture(Of LocalDatabase)
 
@@ -43,7 +43,7 @@ Public Class BillingImportAndGLEntryTests
     Public Sub InvoiceViewer_ShowsAPostedInvoicesStatus()
         Dim d As CaliberData.Data = mDB.Data
         Dim inv As New APClasses.Invoice(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.ClientID = 1, .PayeeType = AlmeVo.Enums.ObjectTypes.Vendor, .PayeeID = 2,
-            .InvoiceNumber = "H41-P1", .InvoiceDate = New Date(2026, 3, 2), .DueDate = New Date(2026, 4, 1), .PostingDate = New Date(2026, 3, 2), .PaymentGLAccountID1 = 1,
+            .InvoiceNumber = "ELEC-301", .InvoiceDate = New Date(2026, 3, 2), .DueDate = New Date(2026, 4, 1), .PostingDate = New Date(2026, 3, 2), .PaymentGLAccountID1 = 1,
             .Received = True, .ReceivedDate = New Date(2026, 3, 2), .APPosted = True}
         inv.LineItems.Add(New APClasses.InvoiceLineItem(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.Description = "Pool service", .Amount = 90D,
             .Quantity = 1, .UnitPrice = 90D, .ExpenseGLAccountID = 8, .CostCenterID = 1, .PostingDate = inv.InvoiceDate})
@@ -66,7 +66,7 @@ Public Class BillingImportAndGLEntryTests
                         shown = viewer.dgMain.AllRows.Select(Function(r) CStr(CType(r.Tag, DataRow)("InvoiceNumber")) & "|" & CStr(CType(r.Tag, DataRow)("StatusString"))).ToArray()
                     End Using
                 End Sub)
-        Assert.Equal({"H41-P1|Posted to GL"}, shown)
+        Assert.Equal({"ELEC-301|Posted to GL"}, shown)
     End Sub
 
     ' Chart of accounts > View (frmGLViewer) on Harbor View Rentals' 1000 Operating Cash: a GL row
@@ -92,8 +92,10 @@ Public Class BillingImportAndGLEntryTests
         Assert.Equal({True, True, True}, enabled)
     End Sub
 
-    ' Enter Journal Entry Batch (frmMultiJEs): a Willow Creek HOA entry, 1000 Operating Cash debit and 5000 Landscaping
-    ' credit, is posted as a GL journal entry (Source GL), the source the GL viewer shows as "GL" and lets edit and reverse.
+    ' Enter Journal Entry Batch (frmMultiJEs): the Client list of the grid's new row offers the active clients; a batch of a
+    ' Willow Creek HOA entry (1000 Operating Cash debit, 5000 Landscaping credit) and a Harbor View Rentals one, each client
+    ' picked in a new row, posts each line in its client's books as a GL journal entry (Source GL), the source the GL
+    ' viewer shows as "GL" and lets edit and reverse.
     <Fact>
     Public Sub JournalEntryBatch_PostsItsLinesAsGLEntries()
         Sta.Run(Sub()
@@ -106,6 +108,8 @@ Public Class BillingImportAndGLEntryTests
                         f.Show()
                         Application.DoEvents()
                         Dim grid = CType(f.GetType().GetField("_dgMain", Any).GetValue(f), DataGridView)
+                        Dim clients = CType(grid.Rows(grid.NewRowIndex).Cells(0), DataGridViewComboBoxCell).Items.Cast(Of Object)().Select(Function(o) CStr(o)).ToArray()
+                        Assert.Equal({"Harbor View Rentals", "Lakeside Corporate", "Willow Creek HOA"}, clients)
                         Dim typeIn = Sub(row As Integer, col As Integer, value As String)
                                          grid.CurrentCell = grid.Rows(row).Cells(col)
                                          grid.BeginEdit(True)
@@ -113,19 +117,20 @@ Public Class BillingImportAndGLEntryTests
                                          grid.EndEdit()
                                          Application.DoEvents()
                                      End Sub
-                        For Each line In {({"5000 - Landscaping", "", "125"}), ({"1000 - Operating Cash", "125", ""})}
+                        For Each line In {({"Willow Creek HOA", "5000 - Landscaping", "", "125"}), ({"Willow Creek HOA", "1000 - Operating Cash", "125", ""}),
+                                          ({"Harbor View Rentals", "5200 - Repairs and Maintenance", "", "80"}), ({"Harbor View Rentals", "1000 - Operating Cash", "80", ""})}
                             Dim r = grid.NewRowIndex
-                            typeIn(r, 0, "Willow Creek HOA")
-                            typeIn(r, 2, line(0))
-                            If line(1) <> "" Then typeIn(r, 3, line(1)) Else typeIn(r, 4, line(2))
-                            typeIn(r, 5, "H41-JE")
+                            typeIn(r, 0, line(0))
+                            typeIn(r, 2, line(1))
+                            If line(2) <> "" Then typeIn(r, 3, line(2)) Else typeIn(r, 4, line(3))
+                            typeIn(r, 5, "Gate repair")
                             typeIn(r, 6, "1 - Operating")
                         Next
                         CType(f.GetType().GetField("_btnSave", Any).GetValue(f), Button).PerformClick()
                         Application.DoEvents()
                     End Using
                 End Sub)
-        Dim posted = mDB.Read("SELECT a.AccountNumber, g.Source FROM GeneralLedger g JOIN Accounts a ON a.AccountID = g.AccountID WHERE g.Description = ? ORDER BY 1", "H41-JE")
-        Assert.Equal({"1000|2", "5000|2"}, posted.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & "|" & r(1)).ToArray())
+        Dim posted = mDB.Read("SELECT g.ClientID, a.AccountNumber, g.Source FROM GeneralLedger g JOIN Accounts a ON a.AccountID = g.AccountID WHERE g.Description = ? ORDER BY 1, 2", "Gate repair")
+        Assert.Equal({"1|1000|2", "1|5000|2", "2|1000|2", "2|5200|2"}, posted.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & "|" & r(1) & "|" & r(2)).ToArray())
     End Sub
 End Class

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' The billing jobs (issue 21) on the local database, through the forms and classes the program opens
+' The billing jobs on the local database, through the forms and classes the program opens
 ' for them, behind the edition check (the session set up as after the login, on the sample
 ' association 1 'Willow Creek HOA').
 Public Class BillingJobTests
@@ -27,17 +27,6 @@ Public Class BillingJobTests
         Assert.True(mDB.Data.ExecuteSQL(sql, er), er)
     End Sub
 
-    Private Shared Function Member(o As Object, name As String) As Object
-        Dim t As Type = o.GetType()
-        Do
-            Dim f As FieldInfo = t.GetField(name, Any)
-            If f IsNot Nothing Then Return f.GetValue(o)
-            Dim p As PropertyInfo = t.GetProperty(name, Any)
-            If p IsNot Nothing Then Return p.GetValue(o)
-            t = t.BaseType
-        Loop
-    End Function
-
     Private Shared Sub SetMember(o As Object, name As String, value As Object)
         Dim t As Type = o.GetType()
         Do
@@ -45,10 +34,6 @@ Public Class BillingJobTests
             If f IsNot Nothing Then f.SetValue(o, value) : Return
             t = t.BaseType
         Loop
-    End Sub
-
-    Private Shared Sub Invoke(o As Object, name As String, ParamArray args As Object())
-        o.GetType().GetMethod(name, Any).Invoke(o, args)
     End Sub
 
     ' Unit billing parameters (frmUnitBillingParameters): the list saved by the form is the list it
@@ -63,7 +48,7 @@ Public Class BillingJobTests
                         lst.Items.Clear()
                         lst.Items.Add(New Common_Objects.ListItem("Ownership", 0))
                         lst.Items.Add(New Common_Objects.ListItem("Square Feet", 0))
-                        Invoke(f, "btnSave_Click", Nothing, EventArgs.Empty)
+                        Invoke(f, "btnSave_Click")
                     End Using
                     Using f As New Caliber.frmUnitBillingParameters()
                         Invoke(f, "LoadBillingParameters")

@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports Xunit
 
-' More billing jobs (issue 21) on the local database, through the program's own forms and classes,
+' More billing jobs on the local database, through the program's own forms and classes,
 ' behind the edition check, on the sample association 1 'Willow Creek HOA'.
 Public Class BillingJobTests2
     Implements IClassFixture(Of LocalDatabase)
@@ -22,10 +22,6 @@ Public Class BillingJobTests2
         Dim er As String = ""
         Assert.True(mDB.Data.ExecuteSQL(sql, er), er)
     End Sub
-
-    Private Shared Function Member(o As Object, name As String) As Object
-        Return o.GetType().GetField(name, Any).GetValue(o)
-    End Function
 
     Private Shared Function Nodes(tree As DevExpress.XtraTreeList.TreeList) As IEnumerable(Of DevExpress.XtraTreeList.Nodes.TreeListNode)
         Return tree.GetNodeList().Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)()

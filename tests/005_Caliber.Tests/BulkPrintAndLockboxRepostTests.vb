@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Issue 31's jobs whose data host procedures were missing, through the program's own forms and loaders on the sample book, from the point behind the edition check.
+' Bulk printing of work queue letters and the lockbox repost, through the program's own forms and loaders on the sample book, from the point behind the edition check.
 Public Class BulkPrintAndLockboxRepostTests
     Implements IClassFixture(Of LocalDatabase)
 
@@ -16,14 +16,6 @@ Public Class BulkPrintAndLockboxRepostTests
         SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
     End Sub
 
-    Private Shared Function Field(Of T)(target As Object, name As String) As T
-        Dim f As FieldInfo = Nothing, ty As Type = target.GetType()
-        Do While f Is Nothing AndAlso ty IsNot Nothing
-            f = ty.GetField(name, Any Or BindingFlags.DeclaredOnly) : ty = ty.BaseType
-        Loop
-        Return CType(If(f IsNot Nothing, f.GetValue(target), target.GetType().GetProperty(name, Any).GetValue(target)), T)
-    End Function
-
     ' Templates: the Welcome Letter is made a work order template too (its Work Order usage ticked, Save). Maintenance
     ' viewer: WO-1002 opened, its letter set to print (Print ticked, Save and Close), then in Bulk Print mode Run Bulk
     ' Print on it: the batch print overrides the company set (the batch option off, at most 12 letters a batch) reach
@@ -34,7 +26,7 @@ Public Class BulkPrintAndLockboxRepostTests
         SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "Welcome1")
         Assert.True(mDB.Data.Login(er), er) ' the manager signed in, with the role's rights (Manage Templates)
         Assert.True(mDB.Data.ExecuteSQL("INSERT INTO Settings (SettingName, SettingValue) VALUES ('OverrideViolationBulkPrint', '1'), ('ViolationBulkPrintBatchMax', '12')", er), er)
-        Caliber.Globals.gUserSettingsPath = IO.Path.Combine(IO.Path.GetTempPath(), "issue31-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
+        Caliber.Globals.gUserSettingsPath = IO.Path.Combine(IO.Path.GetTempPath(), "bulkprint-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
         IO.Directory.CreateDirectory(Caliber.Globals.gUserSettingsPath)
         AlmeVo.Globals.gUserSettingsPath = Caliber.Globals.gUserSettingsPath ' the viewer's own settings (its filters) start unsaved
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
@@ -127,7 +119,7 @@ Public Class BulkPrintAndLockboxRepostTests
     Public Sub ViolationBulkPrint_TakesTheOverridesAndKeepsTheOptions()
         Dim er As String = "", showBatch As Boolean = True
         Assert.True(mDB.Data.ExecuteSQL("INSERT INTO Settings (SettingName, SettingValue) VALUES ('OverrideViolationBulkPrint', '1'), ('ViolationBulkPrintBatchMax', '12')", er), er)
-        Caliber.Globals.gUserSettingsPath = IO.Path.Combine(IO.Path.GetTempPath(), "issue31-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
+        Caliber.Globals.gUserSettingsPath = IO.Path.Combine(IO.Path.GetTempPath(), "bulkprint-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
         IO.Directory.CreateDirectory(Caliber.Globals.gUserSettingsPath)
         AlmeVo.Globals.gUserSettingsPath = Caliber.Globals.gUserSettingsPath ' the viewer's own settings (vset.bin) start unsaved too
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)

@@ -26,11 +26,6 @@ Public Class CheckLayoutAndSignersTests
         Return ds.Tables("T")
     End Function
 
-    Private Shared Function Field(Of T)(o As Object, name As String) As T
-        Dim p = o.GetType().GetProperty(name, Any)
-        Return CType(If(p IsNot Nothing, p.GetValue(o), o.GetType().GetField(name, Any).GetValue(o)), T)
-    End Function
-
     ' A timer on the UI thread that answers each modal box with OK, and names a new check layout.
     Private Shared Function Answerer() As Timer
         Dim t As New Timer With {.Interval = 200}

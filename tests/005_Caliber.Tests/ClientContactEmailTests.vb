@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Issue 47, point 6: an e-mail address added to an association's contact (the association's Contacts tool window >
+' An e-mail address added to an association's contact (the association's Contacts tool window >
 ' Edit Client Contact > the addresses' New > Save) is stored with that client contact.
 Public Class ClientContactEmailTests
     Implements IClassFixture(Of LocalDatabase)

@@ -28,22 +28,6 @@ Public Class ClientKindJobTests
         GetType(AP___Vendor_Management.ucVendorInfo).Assembly.GetType("AP___Vendor_Management.Globals").GetProperty("DT").SetValue(Nothing, mDB.Data)
     End Sub
 
-    Private Shared Function Invoke(target As Object, name As String, ParamArray args As Object()) As Object
-        Return target.GetType().GetMethod(name, Any).Invoke(target, args)
-    End Function
-
-    Private Shared Function Field(Of T)(target As Object, name As String) As T
-        Dim t0 As Type = target.GetType()
-        Do Until t0 Is Nothing
-            Dim f As FieldInfo = t0.GetField(name, Any Or BindingFlags.DeclaredOnly)
-            If f IsNot Nothing Then Return CType(f.GetValue(target), T)
-            Dim p As PropertyInfo = t0.GetProperty(name, Any Or BindingFlags.DeclaredOnly)
-            If p IsNot Nothing Then Return CType(p.GetValue(target), T)
-            t0 = t0.BaseType
-        Loop
-        Throw New MissingFieldException(target.GetType().Name, name)
-    End Function
-
     ' Answers the dialogs a handler opens, as a user does: each tick hands the first open dialog of
     ' a type still waiting to its answer, which closes it.
     Private Shared Function Answer(answers As Dictionary(Of Type, Action(Of Form))) As Timer
@@ -58,10 +42,6 @@ Public Class ClientKindJobTests
         Return t
     End Function
 
-    Private Shared Sub Click(f As Form, name As String)
-        CType(f.Controls.Find(name, True)(0), Button).PerformClick()
-    End Sub
-
     ' The association activated as a user does it (the client dashboard's Change dialog, Active
     ' ticked) is listed in the portfolio tree with the inactive clients hidden; choosing the rental
     ' client (shown with the inactive ones) opens its company dashboard (frmDXMainTreeView).
@@ -75,7 +55,7 @@ Public Class ClientKindJobTests
                                                                    Field(Of CheckBox)(d, "chkActive").Checked = True
                                                                    Field(Of Button)(d, "btnOK").PerformClick()
                                                                End Sub}})
-                        Invoke(uc, "btnChange_Click", Nothing, EventArgs.Empty)
+                        Click(uc, "btnChange")
                     End Using
                     Caliber.Globals.fMain = New Caliber.frmMain()
                     Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
@@ -87,11 +67,11 @@ Public Class ClientKindJobTests
                         GetType(Caliber.frmMain).GetProperty("mAdmin", Any).SetValue(Caliber.Globals.fMain, tv.uAdmin)
                         tv.LoadControl()
                         Dim toggle = Field(Of DevExpress.XtraBars.BarButtonItem)(tv, "tsbShowHideInactiveClients")
-                        If toggle.Caption <> "Show Inactive Clients" Then Invoke(tv, "tsbShowHideInactiveClients_ItemClick", Nothing, Nothing)
+                        If toggle.Caption <> "Show Inactive Clients" Then Click(tv, "tsbShowHideInactiveClients")
                         Dim tree = Field(Of DevExpress.XtraTreeList.TreeList)(tv, "tvMain")
                         Assert.Equal("Willow Creek HOA", CType(tree.Nodes(0).Nodes(0).Nodes(0).Tag, Common_Objects.Client).Name)
                         Assert.Equal(1, tree.Nodes(0).Nodes.Count)
-                        Invoke(tv, "tsbShowHideInactiveClients_ItemClick", Nothing, Nothing)
+                        Click(tv, "tsbShowHideInactiveClients")
                         tree.FocusedNode = tree.Nodes(0).Nodes(1)
                         Assert.Equal("Harbor View Rentals", CType(tree.FocusedNode.Tag, Common_Objects.Client).Name)
                         Dim company = Assert.IsType(Of Caliber.ucCompany)(Caliber.Globals.gCore.CurrentDashboard)
@@ -173,7 +153,7 @@ Public Class ClientKindJobTests
                                                              d.Controls.Find("txtNote", True)(0).Text = "Note on " & k
                                                              Click(d, "btnSave")
                                                          End Sub}})
-                                Invoke(f, "bbiAddNote_ItemClick", Nothing, Nothing)
+                                Click(f, "bbiAddNote")
                             End Using
                         Next
                         Invoke(f, "LoadNotes")
@@ -245,7 +225,7 @@ Public Class ClientKindJobTests
                                                                                opened = d
                                                                                d.Close()
                                                                            End Sub}})
-                            Invoke(f, "tsbNew_Click", Nothing, EventArgs.Empty)
+                            Click(f, "tsbNew")
                         End Using
                     End Using
                     Assert.NotNull(opened)

@@ -2,8 +2,8 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Issue 46's sweep of the added system / closing enum names: a job that took the wrong branch while
-' an added name had a value of its own, through the program's own forms on the sample book.
+' A reversal into a closed AR period and the sign-in sheet's options, through the program's own forms on the
+' sample book.
 Public Class ClosedPeriodAndSignInTests
     Implements IClassFixture(Of LocalDatabase)
 
@@ -22,18 +22,6 @@ Public Class ClosedPeriodAndSignInTests
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
         Caliber.Globals.gDepositSettings = New Common_Objects.DepositSettings()
     End Sub
-
-    Private Shared Function Member(o As Object, name As String) As Object
-        Dim t As Type = o.GetType()
-        Do Until t Is Nothing
-            Dim f = t.GetField(name, Any Or BindingFlags.DeclaredOnly)
-            If f IsNot Nothing Then Return f.GetValue(o)
-            Dim p = t.GetProperty(name, Any Or BindingFlags.DeclaredOnly)
-            If p IsNot Nothing Then Return p.GetValue(o)
-            t = t.BaseType
-        Loop
-        Return Nothing
-    End Function
 
     ' Harbor View Rentals' AR closed through Client Period Closings (its default date, the end of last
     ' month), then on the rental owner ledger (HVR-0102, Owner Dues) the $200.00 dues of 1/1/2026

@@ -33,7 +33,7 @@ Public Class ColumnClashTests
         Try
             Assert.True(New CaliberData.ConnectionSettings With {.ConnectionString = mDB.Data.ConnectionString,
                                                                  .ConnectionType = AlmeVo.Enums.ConnectionTypes.DirectOnly}.Save(er), er)
-            RunSta(Sub()
+            Sta.Run(Sub()
                        Dim answer As New Windows.Forms.Timer With {.Interval = 200}
                        AddHandler answer.Tick, Sub()
                                                    Dim f = Windows.Forms.Application.OpenForms.OfType(Of Common_Objects.frmUnitSelector)().FirstOrDefault()
@@ -73,19 +73,4 @@ Public Class ColumnClashTests
         Return New ArrayList(ds.Tables("BR").Select("ClientID = 1").Select(Function(r) New SharedObjects.ClientBillingRecord(r, client, 1)).ToList())
     End Function
 
-    ' The program's UI thread is single-threaded apartment: its forms and dialogs run on such a thread.
-    Private Shared Sub RunSta(body As Action)
-        Dim failure As Exception = Nothing
-        Dim t As New Thread(Sub()
-                                Try
-                                    body()
-                                Catch ex As Exception
-                                    failure = ex
-                                End Try
-                            End Sub)
-        t.SetApartmentState(ApartmentState.STA)
-        t.Start()
-        t.Join()
-        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
-    End Sub
 End Class

@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Issue 46's sweep of the added lockbox enum names (document types, lockbox sources): a ledger's
+' Lockbox document types and sources: a ledger's
 ' check and coupon items of a payment whose bank works through ConnectLive (Alliance), through the
 ' program's own forms on the sample book.
 Public Class ConnectLiveImageTests
@@ -22,36 +22,23 @@ Public Class ConnectLiveImageTests
         Assert.True(mDB.Data.Login(er), er)
         Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+        Common_Objects.Globals.SecurityService = mDB.Data.SecurityService
         Caliber.Globals.gDepositSettings = New Common_Objects.DepositSettings()
-        ' Both associations keep their operating cash at bank 1, here a ConnectLive (Alliance) bank.
-        Assert.True(mDB.Data.ExecuteSQL("UPDATE Banks SET UseAdvancedIntegration = 2 WHERE BankID = 1", er), er)
+        ' Both associations keep their operating cash at bank 1, here made a ConnectLive (Western Alliance) bank on the Master Bank List.
+        Sta.Run(Sub() WithBank(1, Nothing, Sub(b)
+                                               CType(Member(b, "cboAdvancedIntegration"), ControlsLib.BMComboBox).SelectedIndex = 2
+                                               SaveBank(b)
+                                           End Sub))
     End Sub
-
-    Private Shared Function Member(o As Object, name As String) As Object
-        Dim t As Type = o.GetType()
-        Do Until t Is Nothing
-            Dim f = t.GetField(name, Any Or BindingFlags.DeclaredOnly)
-            If f IsNot Nothing Then Return f.GetValue(o)
-            Dim p = t.GetProperty(name, Any Or BindingFlags.DeclaredOnly)
-            If p IsNot Nothing Then Return p.GetValue(o)
-            t = t.BaseType
-        Loop
-        Return Nothing
-    End Function
 
     Private Shared Sub SetMember(o As Object, name As String, value As Object)
         o.GetType().GetField(name, Any).SetValue(o, value)
     End Sub
 
-    Private Shared Sub Invoke(o As Object, name As String, ParamArray args As Object())
-        o.GetType().GetMethod(name, Any).Invoke(o, args)
-    End Sub
-
     ' The payment (ledger entry GLTransactionID gl) with a lockbox document of the given type.
     Private Function PaymentWithDocument(gl As Integer, docType As Integer) As Integer
-        Dim er As String = ""
         Dim id = CInt(mDB.Read("SELECT ARTransactionID FROM ARTransactions WHERE GLTransactionID = ?", gl).Rows(0)(0))
-        Assert.True(mDB.Data.ExecuteSQL($"INSERT INTO LinkARTransactionToLockboxDocument (ARTransactionID, DocumentID, DocType) VALUES ({id}, 501, {docType})", er), er)
+        mDB.Read("INSERT INTO LinkARTransactionToLockboxDocument (ARTransactionID, DocumentID, DocType) VALUES (?, 501, ?)", id, docType)
         Return id
     End Function
 
@@ -79,7 +66,7 @@ Public Class ConnectLiveImageTests
                         Invoke(f, "LoadThisTransactionAccount")
                         RightClick(f, id)
                         Assert.True(CType(Member(f, "ViewCouponToolStripMenuItem"), ToolStripMenuItem).Available)
-                        Invoke(f, "ViewCouponToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+                        Click(f, "ViewCouponToolStripMenuItem")
                         Dim status = Member(f, "fStatus")
                         Assert.NotNull(status)
                         Assert.StartsWith("Loading coupon from ConnectLive!", CType(Member(status, "lblMessage"), Control).Text)
@@ -107,7 +94,7 @@ Public Class ConnectLiveImageTests
                                                     started = True
                                                     RightClick(d, id)
                                                     check = CType(Member(d, "ViewCheckToolStripMenuItem"), ToolStripMenuItem).Available
-                                                    Invoke(d, "ViewCouponToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+                                                    Click(d, "ViewCouponToolStripMenuItem")
                                                     Dim st = Member(d, "fStatus")
                                                     If st IsNot Nothing Then status = CType(Member(st, "lblMessage"), Control).Text
                                                     Using v As New Caliber.frmViewARTransactionRecord(800, Drawing.Point.Empty)

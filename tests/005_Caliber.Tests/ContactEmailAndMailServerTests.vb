@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' E-mail jobs of issue 47 (point 6) on the sample book, behind the edition check as the other tests here.
+' E-mail jobs on the sample book, behind the edition check as the other tests here.
 ' With the stand-in services up (a printer among them), a run of its own (.ci/test: the trait Needs=services).
 <Trait("Needs", "services")>
 Public Class ContactEmailAndMailServerTests
@@ -49,9 +49,8 @@ Public Class ContactEmailAndMailServerTests
                         f.btnSave.PerformClick()
                     End Using
                 End Sub)
-        Dim stored As New DataSet
-        Assert.True(mDB.Data.SelectFill("EXEC LoadEmails 24, " & con.ContactID, "E", stored, er), er)
-        Assert.Equal({"jim.carter@example.org"}, stored.Tables("E").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Email"))).ToArray())
+        Dim stored = mDB.Read("EXEC LoadEmails 24, ?", con.ContactID)
+        Assert.Equal({"jim.carter@example.org"}, stored.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Email"))).ToArray())
     End Sub
 
     Private Shared Function Descendants(c As Control) As IEnumerable(Of Control)

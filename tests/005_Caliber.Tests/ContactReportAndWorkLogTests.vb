@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' The points of issue 31 left after its first session, each through the program's own form on the
+' The client contact report, the work log, alert history, the change owner wizard and architectural steps, each through the program's own form on the
 ' sample book, from the point behind the edition check.
 Public Class ContactReportAndWorkLogTests
     Implements IClassFixture(Of LocalDatabase)
@@ -18,18 +18,6 @@ Public Class ContactReportAndWorkLogTests
         Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(dir)
         Caliber.Globals.gUserSettingsPath = dir & IO.Path.DirectorySeparatorChar
-    End Sub
-
-    Private Shared Function Member(f As Object, name As String) As Object
-        Dim t As Type = f.GetType()
-        Do Until t.GetField(name, Any) IsNot Nothing OrElse t.GetProperty(name, Any) IsNot Nothing
-            t = t.BaseType
-        Loop
-        Return If(t.GetField(name, Any)?.GetValue(f), t.GetProperty(name, Any).GetValue(f))
-    End Function
-
-    Private Shared Sub Invoke(f As Object, name As String, ParamArray args As Object())
-        f.GetType().GetMethod(name, Any).Invoke(f, args)
     End Sub
 
     ' The report the program's report viewer shows last.
@@ -56,10 +44,10 @@ Public Class ContactReportAndWorkLogTests
                                                         groups.SetItemChecked(i, True)
                                                         groups.Items.SetItemChecked(i, True)
                                                     Next
-                                                    Invoke(o, "btnSelect_Click", Nothing, EventArgs.Empty)
+                                                    Click(o, "btnSelect")
                                                 End Sub
                         f.LoadForm(1, "Willow Creek HOA")
-                        Invoke(f, "tsbPrint_ItemClick", Nothing, Nothing)
+                        Click(f, "tsbPrint")
                         Dim html = ShownReport()
                         Assert.Matches("Architectural Committee[\s\S]*Linda Park[\s\S]*6/30/2027[\s\S]*Board of Directors[\s\S]*Linda Park[\s\S]*1/31/2027", html)
                     End Using
@@ -75,7 +63,7 @@ Public Class ContactReportAndWorkLogTests
                         f.Show()
                         Dim employees = CType(Member(f, "clstEmployees"), ControlsLib.TGCheckedListBox)
                         Assert.Equal({"Omar Haddad", "Rosa Diaz"}, employees.Items.Cast(Of Object).Select(Function(i) i.ToString()).ToArray())
-                        Invoke(f, "btnNext_Click", Nothing, EventArgs.Empty)
+                        Click(f, "btnNext")
                         Assert.Matches("WO-1001[\s\S]*Omar Haddad[\s\S]*WO-1002[\s\S]*Rosa Diaz", ShownReport())
                     End Using
                 End Sub)

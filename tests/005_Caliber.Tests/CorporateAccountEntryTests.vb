@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports Xunit
 
-' Corporate accounting (issue 32, point 13): Harbor View Rentals' corporate transaction account (frmMCBTransactionAccount,
+' Corporate accounting: Harbor View Rentals' corporate transaction account (frmMCBTransactionAccount,
 ' the corporate client's Management Fees account), as the dashboard opens it.
 Public Class CorporateAccountEntryTests
     Implements IClassFixture(Of LocalDatabase)

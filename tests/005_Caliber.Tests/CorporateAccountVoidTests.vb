@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Corporate accounting (issue 32, point 13): Harbor View Rentals' corporate transaction account (frmMCBTransactionAccount, the
+' Corporate accounting: Harbor View Rentals' corporate transaction account (frmMCBTransactionAccount, the
 ' Management Fees account) loaded as the form loads it, its grid's Void Transaction and the Show Reversals button.
 Public Class CorporateAccountVoidTests
     Implements IClassFixture(Of LocalDatabase)

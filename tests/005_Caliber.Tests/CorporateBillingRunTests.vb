@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Corporate accounting (issue 32, point 13): the corporate billing run (frmMCBRunBilling, as the billing records'
+' Corporate accounting: the corporate billing run (frmMCBRunBilling, as the billing records'
 ' Run opens it on the company dashboard of the rental client chosen in the tree: for the corporate accounting client)
 ' opens with no error box and, with two items ticked, Post passes
 ' its checks (the corporate transaction accounts, the corporate payee vendor, each client's code), asks for the

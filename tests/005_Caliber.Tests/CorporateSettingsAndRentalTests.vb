@@ -2,8 +2,8 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Issue 46's sweep (B6: module, date and custom field kinds): each job through the program's own
-' forms on the sample book, failing while the added name had a value of its own.
+' A corporate client's accounting settings, the sign-in sheet's long date and a rental client's note, toolbox
+' menu and AR aging: each job through the program's own forms on the sample book.
 Public Class CorporateSettingsAndRentalTests
     Implements IClassFixture(Of LocalDatabase)
 
@@ -25,34 +25,13 @@ Public Class CorporateSettingsAndRentalTests
         Caliber.Globals.gDepositSettings = New Common_Objects.DepositSettings()
     End Sub
 
-    Private Shared Function Member(o As Object, name As String) As Object
-        Dim t As Type = o.GetType()
-        Do Until t Is Nothing
-            Dim f = t.GetField(name, Any Or BindingFlags.DeclaredOnly)
-            If f IsNot Nothing Then Return f.GetValue(o)
-            Dim p = t.GetProperty(name, Any Or BindingFlags.DeclaredOnly)
-            If p IsNot Nothing Then Return p.GetValue(o)
-            t = t.BaseType
-        Loop
-        Return Nothing
-    End Function
-
-    Private Function Scalar(sql As String) As Integer
-        Dim v As Integer = 0, er As String = ""
-        Assert.True(mDB.Data.SelectScalarInteger(sql, v, er), er)
-        Return v
-    End Function
-
-    ' A timer on the UI thread that hands each modal dialog to reply.
-    Private Shared Function Answer(reply As Action(Of Form)) As Timer
-        Dim t As New Timer With {.Interval = 200, .Enabled = True}
-        AddHandler t.Tick, Sub() Array.ForEach(Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Visible AndAlso d.Modal).ToArray(), reply)
-        Return t
+    Private Function Scalar(sql As String, ParamArray values As Object()) As Integer
+        Return CInt(mDB.Read(sql, values).Rows(0)(0))
     End Function
 
     ' Company dashboard > Settings (the corporate accounting client, Lakeside Corporate), saved: the
-    ' client stays the corporate accounting client the program loads (IntegrateAccounting, which the
-    ' form stores, was its own 22; LoadCorporateClient and the others look for CorporateAcct).
+    ' client stays the corporate accounting client the program loads (the form stores the kind that
+    ' LoadCorporateClient and the others look for).
     <Fact>
     Public Sub CorporateAccountingSettings_Saved_StayTheCorporateClient()
         Dim id As Integer = Scalar("SELECT ClientID FROM Clients WHERE ClientCode = 'LPM'")
@@ -68,8 +47,7 @@ Public Class CorporateSettingsAndRentalTests
     End Sub
 
     ' Generate Sign-in Sheet (Willow Creek HOA) with the date shown in its Long form: the sheet's
-    ' heading carries the long date (DateSelected, which the sheet tests for the long form, was its
-    ' own 2 while the options store Long).
+    ' heading carries the long date, the form the options store.
     <Fact>
     Public Sub SignInSheet_LongDate_IsPrintedInItsLongForm()
         Dim html As String = "", er As String = ""
@@ -97,15 +75,14 @@ Public Class CorporateSettingsAndRentalTests
 
     ' Harbor View Rentals (a rental client): a new note on its architectural request offers "Owner OK"
     ' as its violation notes do, and the account dashboard's toolbox menu names its accounts "Tenant
-    ' Accounts" as the main window's Account menu does (IsRentalClient tested APartments, its own 10,
-    ' and the toolbox menu Residential, its own 13; the rental clients store Rental).
+    ' Accounts" as the main window's Account menu does (both test the rental module the rental clients store).
     <Fact>
     Public Sub RentalClient_NoteAndToolboxMenu_TakeTheRentalBranch()
         Dim er As String = "", ds As New DataSet
         Assert.True(mDB.Data.SelectFill("SELECT UnitID, GroupID FROM UnitAccounts WHERE UnitAccountID = 5 AND ClientID = 2", "U", ds, er), er)
         Dim unitID = CInt(ds.Tables("U").Rows(0)(0)), groupID = CInt(ds.Tables("U").Rows(0)(1))
         Dim arcID = Scalar("INSERT INTO ArchitecturalItems (ClientID, GroupID, UnitID, TAcctID, ProcessStartDate, Status, RequestTypeID, PrimaryStatus, CreatedByType, CreatedBy, ModifiedBy) " &
-                           "SELECT 2, " & groupID & ", " & unitID & ", 0, '2026-02-04', 0, ID, -1, 1, 1, 1 FROM ArchitecturalTypes WHERE ArchitecturalType = 'Fence' RETURNING ArchitecturalID")
+                           "SELECT 2, ?, ?, 0, '2026-02-04', 0, ID, -1, 1, 1, 1 FROM ArchitecturalTypes WHERE ArchitecturalType = 'Fence' RETURNING ArchitecturalID", groupID, unitID)
         Dim prm = New OleDb.OleDbParameter() {AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, arcID, "@ArchitecturalID")}
         Assert.True(mDB.Data.ExecuteSPFill("[LoadArchitecturalItem]", prm, "AI", ds, er), er)
         Dim item As New Caliber.ArchitecturalItem(ds.Tables("AI").Rows.Cast(Of DataRow).Single())
@@ -131,8 +108,7 @@ Public Class CorporateSettingsAndRentalTests
     End Sub
 
     ' Harbor View Rentals > Reporting > Accounts Receivable Aging Report: the owner accounts are listed
-    ' under their rental group (ARModule, which the toolbox passes as the report's rental flag, was
-    ' its own 14; the rental clients store Rental).
+    ' under their rental group (the toolbox passes the rental module as the report's rental flag).
     <Fact>
     Public Sub RentalClient_ARAgingFromTheReportsToolbox_ListsUnderTheRentalGroup()
         Dim html As String = ""

@@ -1,6 +1,6 @@
 Imports Xunit
 
-' Coupon layouts (issue 48): a new layout, as the coupon layout form makes it (its default items, drawn with the
+' Coupon layouts: a new layout, as the coupon layout form makes it (its default items, drawn with the
 ' OCR-A face), saves with its items, and the layouts' loader reads them back.
 Public Class CouponLayoutTests
     Implements IClassFixture(Of LocalDatabase)

@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports DevExpress.XtraBars.Docking
 Imports Xunit
 
-' Issue 42, points 2-5: the dashboards' tool windows in their default layouts, the plat map, the
+' The dashboards' tool windows in their default layouts, the plat map, the
 ' owner account's end date and the account notes, through the program's own forms.
 Public Class DashboardToolWindowTests
     Implements IClassFixture(Of LocalDatabase)
@@ -26,10 +26,6 @@ Public Class DashboardToolWindowTests
         Caliber.Globals.gUserSettingsPath = dir & IO.Path.DirectorySeparatorChar
     End Sub
 
-    Private Shared Function Member(o As Object, name As String) As Object
-        Return o.GetType().GetProperty(name, Any).GetValue(o)
-    End Function
-
     ' Message boxes are answered with their default button, the status windows close themselves.
     Private Shared Function AnswerBoxes() As Timer
         Dim t As New Timer With {.Interval = 200, .Enabled = True}
@@ -37,7 +33,7 @@ Public Class DashboardToolWindowTests
         Return t
     End Function
 
-    ' Account dashboard of the second home (point 2), in its default layout: Accounting Summary and
+    ' Account dashboard of the second home, in its default layout: Accounting Summary and
     ' Contacts are loaded as the dashboard opens, and View > Documents shows the Documents window.
     <Fact>
     Public Sub AccountDashboard_LoadsAndShowsItsToolWindows()
@@ -63,7 +59,7 @@ Public Class DashboardToolWindowTests
                 End Sub)
     End Sub
 
-    ' Plat Map (point 3): a plat saved here (Mono writes the JPEG with 0 dpi) shows in the tool window.
+    ' Plat Map: a plat saved here (Mono writes the JPEG with 0 dpi) shows in the tool window.
     <Fact>
     Public Sub PlatMap_ShowsAPlatSavedHere()
         Sta.Run(Sub()
@@ -79,7 +75,7 @@ Public Class DashboardToolWindowTests
                 End Sub)
     End Sub
 
-    ' Owner Account Entry's End Date (point 4): after a message box over the form, an unticked
+    ' Owner Account Entry's End Date: after a message box over the form, an unticked
     ' end date stays unticked and blank.
     <Fact>
     Public Sub EndDate_StaysUntickedAfterAMessageBox()
@@ -95,7 +91,7 @@ Public Class DashboardToolWindowTests
                 End Sub)
     End Sub
 
-    ' Account notes (point 5): a note shows its author after a reload, and a deleted note leaves
+    ' Account notes: a note shows its author after a reload, and a deleted note leaves
     ' the list at once.
     <Fact>
     Public Sub AccountNotes_ShowTheAuthorAndLoseADeletedNote()

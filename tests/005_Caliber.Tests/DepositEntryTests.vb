@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Deposit entry (issue 30, point 7) through frmDepositEntry as Accounting > Deposit Entry opens it,
+' Deposit entry through frmDepositEntry as Accounting > Deposit Entry opens it,
 ' behind the edition check, on the sample book (Willow Creek HOA: Ana Silva's account 2, James
 ' Carter's account 1; its payment code PMT debits Operating Cash, account 1, and credits Homeowner
 ' Receivables, account 3).
@@ -22,15 +22,6 @@ Public Class DepositEntryTests
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
         Caliber.Globals.gCore.LoadStubs()
     End Sub
-
-    Private Shared Function Invoke(o As Object, name As String, ParamArray args As Object()) As Object
-        Return o.GetType().GetMethod(name, Any).Invoke(o, args)
-    End Function
-
-    Private Shared Function Field(Of T)(o As Object, name As String) As T
-        Dim p As PropertyInfo = o.GetType().GetProperty(name, Any)
-        Return CType(If(p IsNot Nothing, p.GetValue(o), o.GetType().GetField(name, Any).GetValue(o)), T)
-    End Function
 
     ' Two checks (50.00 from Ana Silva, 175.00 from James Carter), each found by the owner search (its
     ' grid showing the owner's name), entered with the payment code and posted: a payment on each
@@ -63,9 +54,9 @@ Public Class DepositEntryTests
                             codes.SelectedItem = codes.Items.Cast(Of Object)().Single(Function(c) CStr(c.PostingCode) = "PMT")
                             Field(Of Control)(f, "txtRefNumber").Text = check.Item2
                             Field(Of Control)(f, "txtAmount").Text = check.Item3
-                            Invoke(f, "btnEnter_Click", Nothing, EventArgs.Empty)
+                            Click(f, "btnEnter")
                         Next
-                        Invoke(f, "btnPost_Click", Nothing, EventArgs.Empty)
+                        Click(f, "btnPost")
                     End Using
                 End Sub)
         Dim ds As New DataSet, er As String = ""

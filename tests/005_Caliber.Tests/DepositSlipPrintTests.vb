@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Issue 40: a deposit slip of two checks lands as a PDF through the print queue of services.sh. Deposit Settings turns
+' A deposit slip of two checks lands as a PDF through the print queue of services.sh. Deposit Settings turns
 ' deposit slips on (the Deposits Viewer then shows); the sample's open deposit (Ana Silva 250, Tom Reed 180), opened
 ' from the viewer's list, is closed with Make Deposit (Close), which asks for the date and offers the slip; the print
 ' dialog's OK prints it to the default printer.
@@ -27,10 +27,6 @@ Public Class DepositSlipPrintTests
         Caliber.Globals.gDepositSettings = New Common_Objects.DepositSettings()
     End Sub
 
-    Private Shared Function Member(Of T)(o As Object, name As String) As T
-        Return CType(o.GetType().GetField(name, Any).GetValue(o), T)
-    End Function
-
     <Fact>
     Public Sub DepositOfTwoChecks_MakeDeposit_PrintsTheSlipAsAPdf()
         Sta.Run(Sub()
@@ -52,7 +48,7 @@ Public Class DepositSlipPrintTests
                                                             closing = True
                                                             f.BeginInvoke(New Action(Sub() f.bbiDeposit.PerformClick()))
                                                         ElseIf TypeOf d Is SharedObjects.frmSelectDate Then
-                                                            Member(Of Button)(d, "_btnSave").PerformClick()
+                                                            Field(Of Button)(d, "_btnSave").PerformClick()
                                                         ElseIf d.AcceptButton IsNot Nothing Then
                                                             d.AcceptButton.PerformClick()
                                                         Else

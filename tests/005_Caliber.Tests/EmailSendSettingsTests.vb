@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Issue 46's sweep of the e-mail enums: the names the program's mail jobs pass for the provider and the sender kind.
+' Mail sent with the user's e-mail settings: the names the program's mail jobs pass for the provider and the sender kind.
 ' The mail goes to the SendGrid stand-in (stubs/SendGrid) on a port of this test's own, as the program's host.
 Public Class EmailSendSettingsTests
     Implements IClassFixture(Of LocalDatabase)

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Jobs that rest on the grid, tree and editor behaviours of the suite's stand-in (issue 33), through
+' Jobs that rest on the grid, tree and editor behaviours of the suite's stand-in, through
 ' the program's own forms on the local database, behind the edition check.
 Public Class GridTreeEditorJobTests
     Implements IClassFixture(Of LocalDatabase)
@@ -18,17 +18,6 @@ Public Class GridTreeEditorJobTests
         Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
         Caliber.Globals.gDepositSettings = New Common_Objects.DepositSettings()
     End Sub
-
-    Private Shared Function Member(o As Object, name As String) As Object
-        Dim t As Type = o.GetType()
-        Do
-            Dim f As FieldInfo = t.GetField(name, Any)
-            If f IsNot Nothing Then Return f.GetValue(o)
-            Dim p As PropertyInfo = t.GetProperty(name, Any)
-            If p IsNot Nothing Then Return p.GetValue(o)
-            t = t.BaseType
-        Loop
-    End Function
 
     Private Function Rows(sql As String) As DataTable
         Dim ds As New DataSet, er As String = ""

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' A homeowner's account (issue 34, point 11): the ledger dialog opened for one of the home's
+' A homeowner's account: the ledger dialog opened for one of the home's
 ' transaction accounts shows that account, behind the edition check.
 Public Class HomeAccountLedgerTests
     Implements IClassFixture(Of LocalDatabase)

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' The group dashboard's indicator buttons (issue 46 sweep, ToggleStates): each click moves to the
+' The group dashboard's indicator buttons (ToggleStates): each click moves to the
 ' next colour, whose number is also the button's glyph in the form's image list.
 Public Class IndicatorButtonTests
 

@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Payables jobs of issue 45 through the program's own forms and classes, on the local database
+' Payables jobs (invoice entry, memorized invoices, central disbursing, check images, owner remittance) through the program's own forms and classes, on the local database
 ' (db/setup.sh sample), behind the edition check as the other tests of this project.
 Public Class InvoiceEntryAndDisbursingTests
     Implements IClassFixture(Of LocalDatabase)
@@ -35,7 +35,7 @@ Public Class InvoiceEntryAndDisbursingTests
         Next
     End Sub
 
-    ' New Invoice Entry (45.1): choosing Willow Creek HOA lists the vendors it may use, with their payment types and terms, and
+    ' New Invoice Entry: choosing Willow Creek HOA lists the vendors it may use, with their payment types and terms, and
     ' its bank accounts by their shown names; choosing a vendor offers Check.
     <Fact>
     Public Sub InvoiceEntry_ListsTheClientsVendorsAndBankAccounts()
@@ -88,13 +88,13 @@ Public Class InvoiceEntryAndDisbursingTests
                 End Sub)
     End Sub
 
-    ' Memorized invoices (45.2): an invoice memorized from the entry form is listed by the Memorized Invoices window, and
+    ' Memorized invoices: an invoice memorized from the entry form is listed by the Memorized Invoices window, and
     ' Generate Invoices makes a new invoice of it with its lines.
     <Fact>
     Public Sub MemorizedInvoice_IsListed_AndGenerateMakesIt()
         Dim d As CaliberData.Data = mDB.Data
         Dim inv As New APClasses.Invoice(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.ClientID = 1, .PayeeType = AlmeVo.Enums.ObjectTypes.Vendor, .PayeeID = 2,
-            .InvoiceNumber = "H45-M1", .InvoiceDate = New Date(2026, 3, 2), .DueDate = New Date(2026, 4, 1), .PaymentGLAccountID1 = 1, .Recurring = True}
+            .InvoiceNumber = "MEM-101", .InvoiceDate = New Date(2026, 3, 2), .DueDate = New Date(2026, 4, 1), .PaymentGLAccountID1 = 1, .Recurring = True}
         For Each amount In {80D, 45D}
             inv.LineItems.Add(New APClasses.InvoiceLineItem(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.Description = "Light " & amount, .Amount = amount,
                 .Quantity = 1, .UnitPrice = amount, .ExpenseGLAccountID = 8, .CostCenterID = 1, .PostingDate = inv.InvoiceDate})
@@ -116,7 +116,7 @@ Public Class InvoiceEntryAndDisbursingTests
         Assert.Equal({"125|2"}, made.Rows.Cast(Of DataRow)().Select(Function(r) CDec(r(0)).ToString("0") & "|" & r(1)).ToArray())
     End Sub
 
-    ' Central disbursing (45.4): the window's pending transfers preview lists the two waiting payments by client with their
+    ' Central disbursing: the window's pending transfers preview lists the two waiting payments by client with their
     ' amounts, and the pending payments and processed transfers windows open on what it loaded.
     <Fact>
     Public Sub CentralDisbursing_PreviewsThePendingTransfers_AndItsWindowsOpen()
@@ -137,7 +137,7 @@ Public Class InvoiceEntryAndDisbursingTests
                 End Sub)
     End Sub
 
-    ' Check images (45.3): check 2001's check drawn for its invoice as the payments window draws those it doesn't print
+    ' Check images: check 2001's check drawn for its invoice as the payments window draws those it doesn't print
     ' (CheckPrinting, silent) stores its check and stub images; Select in the Payment Viewer shows the stored check, not
     ' "Check Image Missing".
     <Fact>
@@ -156,9 +156,8 @@ Public Class InvoiceEntryAndDisbursingTests
                         f.rdAll.Checked = True
                         f.btnRefresh.PerformClick()
                         Dim row = f.dgMain.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CType(r.Tag, APClasses.Payment).CheckNumber = "2001")
-                        Dim p = CType(row.Tag, APClasses.Payment), d As CaliberData.Data = mDB.Data, linked As New DataSet, er As String = ""
-                        Assert.True(d.SelectFill("EXEC LoadInvoicesLinkedToPayment " & p.PaymentID, "Inv", linked, er), er)
-                        p.Invoices.Add(New APClasses.Invoice(linked.Tables("Inv").Rows(0), d.ConnectionString, d.URL, d.ConnectionType, 1))
+                        Dim p = CType(row.Tag, APClasses.Payment), d As CaliberData.Data = mDB.Data
+                        p.Invoices.Add(New APClasses.Invoice(mDB.Read("EXEC LoadInvoicesLinkedToPayment ?", p.PaymentID).Rows(0), d.ConnectionString, d.URL, d.ConnectionType, 1))
                         Dim client As New APClasses.ClientAccountCollection(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.ClientID = p.ClientID, .APBasis = p.APBasis}
                         Dim account As New APClasses.AccountPaymentCollection(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.ClientID = p.ClientID, .AccountID1 = p.PaymentGLAccountID1}
                         Assert.True(New APClasses.CheckPrinting(False, False, d.ConnectionString, d.URL, d.ConnectionType, 1).PrintCheck(p, account, client, True, "Invoice # BSE-1990", New PrintDialog()))
@@ -174,7 +173,7 @@ Public Class InvoiceEntryAndDisbursingTests
         End Using
     End Sub
 
-    ' Remit Funds to Rental Owners (45.5): ticking Harbor View Rentals lists its owners with what each may be remitted; Post, paid from
+    ' Remit Funds to Rental Owners: ticking Harbor View Rentals lists its owners with what each may be remitted; Post, paid from
     ' Operating Cash, writes the invoice of Owen Reed's $200 to the owner.
     <Fact>
     Public Sub RemitFunds_ListsHarborViewsOwners_AndPostsTheInvoiceToOwenReed()
@@ -200,7 +199,7 @@ Public Class InvoiceEntryAndDisbursingTests
         Assert.Equal({"200|1000"}, written.Rows.Cast(Of DataRow)().Select(Function(r) CDec(r(0)).ToString("0") & "|" & r(2)).ToArray())
     End Sub
 
-    ' AP workflow (45.6): a stage saved with no name (the AP setup's save) is loaded back with its process, with an empty name.
+    ' AP workflow: a stage saved with no name (the AP setup's save) is loaded back with its process, with an empty name.
     <Fact>
     Public Sub WorkflowStage_SavedWithNoName_LoadsWithItsProcess()
         Dim conn As New Caliber.Models.General.UserConnection(mDB.Data.ConnectionString, mDB.Data.URL, CInt(AlmeVo.Enums.ConnectionTypes.DirectOnly), 1, "manager", "pw", "Maria Lopez")

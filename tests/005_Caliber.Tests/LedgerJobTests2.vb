@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' More ledger jobs (issue 24) through the program's own forms, on the local database, from the point
+' More ledger jobs through the program's own forms, on the local database, from the point
 ' behind the edition check: bank reconciliation reports, the master chart, corporate accounting.
 Public Class LedgerJobTests2
     Implements IClassFixture(Of LocalDatabase)
@@ -22,10 +22,6 @@ Public Class LedgerJobTests2
         Dim er As String = ""
         Assert.True(mDB.Data.ExecuteSQL(sql, er), er)
     End Sub
-
-    Private Shared Function Member(o As Object, name As String) As Object
-        Return o.GetType().GetField(name, Any).GetValue(o)
-    End Function
 
     ' Bank reconciliation (frmPriorReconReports): the bank account's kept reports of both kinds are
     ' listed newest first; another account's are not.

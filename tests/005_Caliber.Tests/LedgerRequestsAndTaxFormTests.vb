@@ -2,9 +2,8 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Issue 46's sweep of the added accounting request, corporate transaction and tax form enum names: a
-' job that took the wrong branch while an added name had a value of its own, through the program's
-' own forms on the sample book.
+' Accounting requests from the ledgers, a corporate fee's details, 1096s and a payment's void and reissue,
+' through the program's own forms on the sample book.
 Public Class LedgerRequestsAndTaxFormTests
     Implements IClassFixture(Of LocalDatabase)
 
@@ -24,22 +23,6 @@ Public Class LedgerRequestsAndTaxFormTests
         Caliber.Globals.gDepositSettings = New Common_Objects.DepositSettings()
         Caliber.Globals.gCore.LoadStubs()
     End Sub
-
-    Private Shared Function Member(o As Object, name As String) As Object
-        Dim t As Type = o.GetType()
-        Do Until t Is Nothing
-            Dim f = t.GetField(name, Any Or BindingFlags.DeclaredOnly)
-            If f IsNot Nothing Then Return f.GetValue(o)
-            Dim p = t.GetProperty(name, Any Or BindingFlags.DeclaredOnly)
-            If p IsNot Nothing Then Return p.GetValue(o)
-            t = t.BaseType
-        Loop
-        Return Nothing
-    End Function
-
-    Private Shared Function Invoke(o As Object, name As String, ParamArray args As Object()) As Object
-        Return o.GetType().GetMethod(name, Any).Invoke(o, args)
-    End Function
 
     ' A timer on the UI thread that closes the status windows, hands each open accounting request
     ' dialog to seen (then closes it) and answers other modal windows with OK, after also.
@@ -176,7 +159,7 @@ Public Class LedgerRequestsAndTaxFormTests
                         Dim view = CType(Member(f, "gvmain"), DevExpress.XtraGrid.Views.Grid.GridView)
                         view.ClearSelection()
                         view.SelectRow(shown.FindIndex(Function(t) t.ARTransactions(0).Description = "January management fee"))
-                        Invoke(f, "ViewDetailsToolStripMenuItem_Click", f, EventArgs.Empty)
+                        Click(f, "ViewDetailsToolStripMenuItem")
                     End Using
                 End Sub)
         Assert.Equal(2, lines)
@@ -197,7 +180,7 @@ Public Class LedgerRequestsAndTaxFormTests
                                                          s.Close()
                                                      Next
                                                  End Sub
-                        Invoke(fm, "Output1096sToolStripMenuItem_Click", fm, EventArgs.Empty)
+                        Click(fm, "Output1096sToolStripMenuItem")
                     End Using
                 End Sub)
         Assert.Equal("Output 1096's for Central Disbursing", caption)

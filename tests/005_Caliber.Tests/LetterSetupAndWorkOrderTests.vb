@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Issue 44, points 5, 6 and 8: an association's violation letter setup, work order numbers and an
+' An association's violation letter setup, work order numbers and an
 ' architectural request's stage, through the program's own forms and classes.
 Public Class LetterSetupAndWorkOrderTests
     Implements IClassFixture(Of LocalDatabase)
@@ -22,10 +22,6 @@ Public Class LetterSetupAndWorkOrderTests
         Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
     End Sub
 
-    Private Shared Function Member(o As Object, name As String) As Object
-        Return o.GetType().GetProperty(name, Any).GetValue(o)
-    End Function
-
     Private Function Scalar(sql As String, id As Integer) As String
         Using cn As New OleDb.OleDbConnection(mDB.Data.ConnectionString), cmd As New OleDb.OleDbCommand(sql, cn)
             cmd.Parameters.Add(AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, id, "@ID"))
@@ -34,7 +30,7 @@ Public Class LetterSetupAndWorkOrderTests
         End Using
     End Function
 
-    ' Client Info > Management Setup (point 5): it opens and saves with the portal's violation
+    ' Client Info > Management Setup: it opens and saves with the portal's violation
     ' setting, and the association's letter process is chosen from the violation letter processes.
     <Fact>
     Public Sub ManagementSetup_SetsTheLetterProcessAndThePortalSetting()
@@ -55,7 +51,7 @@ Public Class LetterSetupAndWorkOrderTests
                 End Sub)
     End Sub
 
-    ' New work order (point 6): the number the form shows is the number saved, in the
+    ' New work order: the number the form shows is the number saved, in the
     ' association's form (client code, group code, year, sequence).
     <Fact>
     Public Sub NewWorkOrder_SavesTheNumberItShows()
@@ -78,7 +74,7 @@ Public Class LetterSetupAndWorkOrderTests
                 End Sub)
     End Sub
 
-    ' Architectural request (point 8): the "Advanced to" action the processing saves moves the
+    ' Architectural request: the "Advanced to" action the processing saves moves the
     ' request's own StageID to that stage.
     <Fact>
     Public Sub AdvancingARequest_WritesItsStage()

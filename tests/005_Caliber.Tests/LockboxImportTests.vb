@@ -1,6 +1,6 @@
 Imports Xunit
 
-' Lockbox import (issue 32, point 18): a file of two payments, imported through the main window's Import Lockbox
+' Lockbox import: a file of two payments, imported through the main window's Import Lockbox
 ' File menu (frmMain LockBoxMenuItemClick), finds the homes the payments are for (by their lockbox code and account
 ' numbers), and posts them to their ledgers.
 Public Class LockboxImportTests
@@ -22,7 +22,7 @@ Public Class LockboxImportTests
     <Fact>
     Public Sub LockboxFile_OfTwoPayments_IsPostedToTheirHomes()
         Dim shown As New List(Of String), answered As New HashSet(Of Windows.Forms.Form)
-        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "lockbox-h41-" & Guid.NewGuid().ToString("N") & ".txt")
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "lockbox-" & Guid.NewGuid().ToString("N") & ".txt")
         IO.File.WriteAllText(file, "Data" & vbLf & "0412,WCH-0002,50.00,1201,01/20/2026" & vbLf & "0412,WCH-0003,175.00,1202,01/20/2026" & vbLf)
         Sta.Run(Sub()
                     Using main As New Caliber.frmMain(), answerer As New Windows.Forms.Timer With {.Interval = 300, .Enabled = True}

@@ -2,8 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Jobs mended by the issue 46 sweep of the note, picture and architectural names the project added
-' with values of their own, each through the program's own form on the sample book.
+' Notes, a sent letter step and an invoice's note, each through the program's own form on the sample book.
 Public Class NotesAndLetterStepTests
     Implements IClassFixture(Of LocalDatabase)
 
@@ -21,20 +20,8 @@ Public Class NotesAndLetterStepTests
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
     End Sub
 
-    Private Shared Function Member(o As Object, name As String) As Object
-        Dim t As Type = o.GetType()
-        Do Until t Is Nothing
-            Dim f = t.GetField(name, Any Or BindingFlags.DeclaredOnly)
-            If f IsNot Nothing Then Return f.GetValue(o)
-            Dim p = t.GetProperty(name, Any Or BindingFlags.DeclaredOnly)
-            If p IsNot Nothing Then Return p.GetValue(o)
-            t = t.BaseType
-        Loop
-        Return Nothing
-    End Function
-
     ' The Notes toolbox of an association's dashboard (Willow Creek HOA) lists the notes on the
-    ' association's record (NoteTypes.Toolbox was its own 19, so none came back).
+    ' association's record.
     <Fact>
     Public Sub NotesToolbox_ListsTheAssociationsNotes()
         Dim notes As String() = Nothing
@@ -64,8 +51,8 @@ Public Class NotesAndLetterStepTests
 
     ' Architectural request (Willow Creek HOA, 14 Willow Ln, "Architectural review"): a click on its
     ' done "Send letter" step, answered Yes, reverses the step: the letter's action is dropped and
-    ' the step is open again when the request is loaded anew (Record_Letter, the reversal's letter
-    ' case, was its own 9, and the stored step types are 0-5).
+    ' the step is open again when the request is loaded anew (the reversal's letter case is the stored
+    ' letter step type).
     <Fact>
     Public Sub ReversingASentLetterStep_OpensTheStepAgain()
         Dim er As String = "", ds As New DataSet
@@ -94,8 +81,8 @@ Public Class NotesAndLetterStepTests
         Assert.DoesNotContain(stepID, LoadArcItem(id).StepActions.Select(Function(a) a.StepID))
     End Sub
     ' New Invoice Entry (Willow Creek HOA, Greenway Landscaping): a note added on the invoice's Notes
-    ' tab is listed there when the saved invoice is opened again (the tab saved its notes as
-    ' Miscellaneous, its own 19, and loads them as GeneralNote).
+    ' tab is listed there when the saved invoice is opened again (the tab saves and loads its notes
+    ' as general notes).
     <Fact>
     Public Sub InvoiceEntryNote_IsListedWhenTheInvoiceIsOpenedAgain()
         GetType(AP___Invoice_Entry.frmInvoiceEntry).Assembly.GetType("AP___Invoice_Entry.Globals").GetProperty("DT").SetValue(Nothing, mDB.Data)

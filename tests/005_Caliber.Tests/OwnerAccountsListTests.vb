@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' The account dashboard's Owner Accounts list (issue 32): the account numbers it shows, its Delete, the account it opens.
+' The account dashboard's Owner Accounts list: the account numbers it shows, its Delete, the account it opens.
 Public Class OwnerAccountsListTests
     Implements IClassFixture(Of LocalDatabase)
 

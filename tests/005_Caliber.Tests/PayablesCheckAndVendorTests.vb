@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Payables jobs of issue 32 through the program's own forms and classes, on the local database
+' Payables jobs (checks, vendors, positive pay, central disbursing) through the program's own forms and classes, on the local database
 ' (db/setup.sh sample), behind the edition check as the other tests of this project.
 Public Class PayablesCheckAndVendorTests
     Implements IClassFixture(Of LocalDatabase)
@@ -132,7 +132,7 @@ Public Class PayablesCheckAndVendorTests
                     End Using
                 End Sub)
         Assert.Equal({"First Community Bank|4"}, offered)
-        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "h4-pospay-" & Guid.NewGuid().ToString("N"))
+        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "pospay-" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(folder)
         Dim pp As New BelteLin.PositivePayFileGeneration(1, New Date(2025, 1, 1), 4, folder)
         Dim er As String = ""
@@ -157,7 +157,7 @@ Public Class PayablesCheckAndVendorTests
                             Dim cells = Function(grid As DataGridView, col As Integer) grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(col).Value)).ToArray()
                             Assert.Equal({"1000|Disbursing Cash", "2100|Due to Associations"}, f.dgMain.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(0).Value & "|" & r.Cells(1).Value).OrderBy(Function(x) x).ToArray())
                             Assert.Equal({"Bright Spark Electric", "Greenway Landscaping"}, cells(f.dgPendingTransfers, 2).OrderBy(Function(x) x).ToArray())
-                            Assert.Equal(0, f.dgPendingPayments.Rows.Count) ' the pending payments are the transfers made (issue 45.4): none yet
+                            Assert.Equal(0, f.dgPendingPayments.Rows.Count) ' the pending payments are the transfers made: none yet
                         End Using
                     End Using
                 End Sub)

@@ -32,10 +32,6 @@ Public Class PaymentsJobTests
         Return o
     End Function
 
-    Private Shared Sub Invoke(target As Object, name As String)
-        target.GetType().GetMethod(name, Any).Invoke(target, If(target.GetType().GetMethod(name, Any).GetParameters().Length = 0, Nothing, New Object() {Nothing, EventArgs.Empty}))
-    End Sub
-
     ' Deposits: a new register opened from the register picker (New) is listed, open, by the
     ' picker of the same client and bank account, with the bank account's name.
     <Fact>

@@ -24,10 +24,6 @@ Public Class PaymentsJobTests2
         Assert.True(mDB.Data.ExecuteSQL(sql, er), er)
     End Sub
 
-    Private Shared Sub Click(target As Object, name As String)
-        target.GetType().GetMethod(name, Any).Invoke(target, {Nothing, EventArgs.Empty})
-    End Sub
-
     ' Delinquency stage order (frmConfigDelinquencyStageOrder): a stage moved up and saved is
     ' listed in its new place when the form opens again.
     <Fact>
@@ -42,8 +38,8 @@ Public Class PaymentsJobTests2
                         Dim grid = CType(f.GetType().GetField("_dgStages", Any).GetValue(f), DataGridView)
                         grid.ClearSelection()
                         grid.Rows(1).Selected = True
-                        Click(f, "btnUp_Click")
-                        Click(f, "btnSave_Click")
+                        Invoke(f, "btnUp_Click")
+                        Invoke(f, "btnSave_Click")
                         Assert.Equal(DialogResult.OK, f.DialogResult)
                     End Using
                     Using f As New Delinquency.frmConfigDelinquencyStageOrder()

@@ -2,8 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Issue 46's sweep of the added positive pay, account numbering and non-standard ACH enum names: a
-' job that took the wrong branch while an added name had a value of its own, through the program's
+' A bank's positive pay formats and pre-note and the company's account numbering, through the program's
 ' own forms on the sample book.
 Public Class PositivePayAndNumberingTests
     Implements IClassFixture(Of LocalDatabase)
@@ -20,18 +19,6 @@ Public Class PositivePayAndNumberingTests
         Assert.True(mDB.Data.Login(er), er)
         Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
     End Sub
-
-    Private Shared Function Member(o As Object, name As String) As Object
-        Dim t As Type = o.GetType()
-        Do Until t Is Nothing
-            Dim f = t.GetField(name, Any Or BindingFlags.DeclaredOnly)
-            If f IsNot Nothing Then Return f.GetValue(o)
-            Dim p = t.GetProperty(name, Any Or BindingFlags.DeclaredOnly)
-            If p IsNot Nothing Then Return p.GetValue(o)
-            t = t.BaseType
-        Loop
-        Return Nothing
-    End Function
 
     ' A timer on the UI thread that answers each dialog: the save dialog with the path given, the
     ' others (messages) by closing them.

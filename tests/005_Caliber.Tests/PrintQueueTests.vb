@@ -2,12 +2,12 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' The stand-in services of 005_Caliber/services.sh (issue 40: the print queue, issue 47: the mail server), started for
+' The stand-in services of 005_Caliber/services.sh (the print queue and the mail server), started for
 ' the tests with a settings folder and ports of their own: what the program prints lands as PDF files in
 ' <Folder>/Caliber/printed, the mail it sends in <Folder>/Caliber/mail/new.
 Public Class StandInServices
     Implements IDisposable
-    Public ReadOnly Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "h40-print-" & Guid.NewGuid().ToString("N"))
+    Public ReadOnly Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "print-queue-" & Guid.NewGuid().ToString("N"))
     Public ReadOnly SmtpPort As Integer = FreePort()
     Private ReadOnly mCupsPort As Integer = FreePort()
     Private ReadOnly mScript As String

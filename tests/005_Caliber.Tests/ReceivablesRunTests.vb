@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports Xunit
 
-' Receivables and billing (issue 32) on the sample book, through the program's own forms and classes,
+' Receivables and billing on the sample book, through the program's own forms and classes,
 ' behind the edition check: association 1 'Willow Creek HOA' (homes WCH-0001..0003, accounts 1-3),
 ' association 2 'Harbor View Rentals'.
 Public Class ReceivablesRunTests
@@ -34,14 +34,6 @@ Public Class ReceivablesRunTests
         Return ds.Tables("S").Rows(0)(0)
     End Function
 
-    Private Shared Function Member(o As Object, name As String) As Object
-        Return o.GetType().GetField(name, Any).GetValue(o)
-    End Function
-
-    Private Shared Function Invoke(o As Object, name As String, ParamArray args As Object()) As Object
-        Return o.GetType().GetMethod(name, Any).Invoke(o, args)
-    End Function
-
     ' Statement layouts (FrmStatementLayout, Print Test Statement): the test page, made with no
     ' statement data, is written as a PDF to the user's statements folder.
     <Fact>
@@ -50,7 +42,7 @@ Public Class ReceivablesRunTests
         Dim before As Integer = If(IO.Directory.Exists(folder), IO.Directory.GetFiles(folder, "statement*.pdf").Length, 0)
         Sta.Run(Sub()
                     Using f As New Caliber.FrmStatementLayout()
-                        Invoke(f, "btnTest_Click", Nothing, EventArgs.Empty)
+                        Invoke(f, "btnTest_Click")
                     End Using
                 End Sub)
         Assert.Equal(before + 1, IO.Directory.GetFiles(folder, "statement*.pdf").Length)
@@ -80,7 +72,7 @@ Public Class ReceivablesRunTests
                     Using f As New Caliber.frmNextDuesOptions(Caliber.frmNextDuesOptions.DuesOptions.ThisClient, 0)
                         CType(Member(f, "_dpStart"), Object).Value = New Date(2026, 1, 1)
                         CType(Member(f, "_dpEnd"), Object).Value = New Date(2026, 1, 31)
-                        Invoke(f, "btnUpdate_Click", Nothing, EventArgs.Empty)
+                        Invoke(f, "btnUpdate_Click")
                     End Using
                 End Sub)
         Assert.Equal("150.00|150.00|175.00", CStr(Scalar("SELECT string_agg(round(NextDuesAmount, 2)::text, '|' ORDER BY UnitAccountID) FROM UnitAccounts WHERE ClientID = 1")))
@@ -138,7 +130,7 @@ Public Class ReceivablesRunTests
                                                             For Each payment In tree.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().SelectMany(Function(n) n.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)())
                                                                 payment.Checked = True
                                                             Next
-                                                            Invoke(f, "btnOK_Click", Nothing, EventArgs.Empty)
+                                                            Click(f, "btnOK")
                                                             Dim ticked = CType(f, Caliber.frmClientAndpaymentSelect).SelectedRows.Cast(Of DataRow)().ToList()
                                                             items.Tables.Add(ticked.First().Table.Clone())
                                                             ticked.ForEach(Sub(r) items.Tables(0).Rows.Add(r.ItemArray))
@@ -149,7 +141,7 @@ Public Class ReceivablesRunTests
                                                         End If
                                                     Next
                                                 End Sub
-                        Invoke(main, "mniOutgoingACH_Click", Nothing, EventArgs.Empty)
+                        Click(main, "mniOutgoingACH")
                     End Using
                 End Sub)
         Assert.StartsWith("Greenway Landscaping", offered)

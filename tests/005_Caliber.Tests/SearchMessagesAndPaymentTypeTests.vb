@@ -3,9 +3,9 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Jobs that took the wrong branch while an enum name the project added had a value of its own
-' where the program means an existing member (issue 46), each through the program's own code on
-' the sample book, behind the edition check.
+' The dashboards' toolbox menus, the rental owner ledger, the owner search, messages, violation templates, the
+' posting code breakdown, Veltalix payments and queued coupons, each through the program's own code on the
+' sample book, behind the edition check.
 Public Class SearchMessagesAndPaymentTypeTests
     Implements IClassFixture(Of LocalDatabase)
 
@@ -25,22 +25,6 @@ Public Class SearchMessagesAndPaymentTypeTests
         Caliber.Globals.gDepositSettings = New Common_Objects.DepositSettings()
     End Sub
 
-    Private Shared Function Member(o As Object, name As String) As Object
-        Dim t As Type = o.GetType()
-        Do Until t Is Nothing
-            Dim f = t.GetField(name, Any Or BindingFlags.DeclaredOnly)
-            If f IsNot Nothing Then Return f.GetValue(o)
-            Dim p = t.GetProperty(name, Any Or BindingFlags.DeclaredOnly)
-            If p IsNot Nothing Then Return p.GetValue(o)
-            t = t.BaseType
-        Loop
-        Return Nothing
-    End Function
-
-    Private Shared Function Invoke(o As Object, name As String, ParamArray args As Object()) As Object
-        Return o.GetType().GetMethod(name, Any).Invoke(o, args)
-    End Function
-
     ' A timer on the UI thread that closes the status windows and answers each message box with OK.
     Private Shared Function Closer(Optional also As Action = Nothing) As Timer
         Dim t As New Timer With {.Interval = 300, .Enabled = True}
@@ -51,7 +35,7 @@ Public Class SearchMessagesAndPaymentTypeTests
         Return t
     End Function
 
-    ' Point 1. A right-click on the home, division, client, group and account dashboards (each raises
+    ' A right-click on the home, division, client, group and account dashboards (each raises
     ' the dashboard kind it names) lists in the toolbox that dashboard's own menu.
     <Fact>
     Public Sub DashboardRightClick_ListsThatDashboardsToolboxMenu()
@@ -71,7 +55,7 @@ Public Class SearchMessagesAndPaymentTypeTests
                 End Sub)
     End Sub
 
-    ' Point 2. The rental owner ledger (Harbor View Rentals, HVR-0102's Accounting Summary, its
+    ' The rental owner ledger (Harbor View Rentals, HVR-0102's Accounting Summary, its
     ' account opened): its $200.00 charge is listed and the balance line shows it.
     <Fact>
     Public Sub RentalOwnerLedger_ListsTheChargeAndItsBalance()
@@ -103,11 +87,11 @@ Public Class SearchMessagesAndPaymentTypeTests
         Assert.Contains("$200.00", balance)
     End Sub
 
-    ' Point 3. Search toolbox, Owner Last Name (its first choice) "Silva" everywhere: the results list
-    ' Ana Silva's home, and Select opens her account (14 Willow Ln).
+    ' Search toolbox, Owner Last Name (its first choice) "Silva" everywhere: the one home found, Ana
+    ' Silva's (14 Willow Ln), opens its account without a results list.
     <Fact>
-    Public Sub OwnerNameSearch_ListsTheHome_AndSelectOpensTheAccount()
-        Dim er As String = "", home As String = IO.Path.Combine(IO.Path.GetTempPath(), "search46-" & Guid.NewGuid().ToString("N"))
+    Public Sub OwnerNameSearch_OfOneHome_OpensItsAccount()
+        Dim er As String = "", home As String = IO.Path.Combine(IO.Path.GetTempPath(), "owner-search-" & Guid.NewGuid().ToString("N"))
         Dim oldHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
         IO.Directory.CreateDirectory(home)
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", home)
@@ -125,38 +109,30 @@ Public Class SearchMessagesAndPaymentTypeTests
                         Member(f, "chkEverywhere").Checked = True
                         Member(f, "cboSearch").Text = "Owner Last Name"
                         Member(f, "txtSearch").Text = "Silva"
-                        Invoke(f, "btnSearch_Click", Nothing, EventArgs.Empty)
-                        Dim until As Date = Now.AddSeconds(30)
-                        Do While f.fSR Is Nothing AndAlso Now < until
-                            Application.DoEvents()
-                            ' Under Mono a worker reports its completion only to the process's first UI thread: the
-                            ' toolbox's own completion step is run with what its worker found.
-                            Dim ds = CType(Member(f, "ds"), DataSet)
-                            If ds IsNot Nothing AndAlso ds.Tables("Results") IsNot Nothing AndAlso f.fSR Is Nothing Then Invoke(f, "bgw1_RunWorkerCompleted", Nothing, New System.ComponentModel.RunWorkerCompletedEventArgs(ds, Nothing, False))
-                        Loop
-                        Dim grid = CType(f.fSR.Controls.Find("dgMain", True).Single(), DataGridView)
-                        Assert.Equal({"Ana Silva|14 Willow Ln|WCH-0002"}, grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(3).Value & "|" & r.Cells(4).Value & "|" & r.Cells(6).Value).Distinct().ToArray())
-                        f.fSR.SelectItem(CType(grid.Rows(0).Tag, DataRow))
+                        Click(f, "btnSearch")
+                        WaitFor(Function() TypeOf Caliber.Globals.gCore.CurrentDashboard Is Caliber.ucAcct)
                         Dim acct = Assert.IsType(Of Caliber.ucAcct)(Caliber.Globals.gCore.CurrentDashboard)
                         Sta.WaitForToolWindowWorkers(acct)
                         Assert.Equal("14 Willow Ln", Caliber.Globals.gCore.CurrentUnit.Address1)
-                        f.fSR.Close()
+                        Assert.Null(f.fSR)
                     End Using
                 End Sub)
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", oldHome)
         IO.Directory.Delete(home, True)
     End Sub
 
-    ' Point 4. A message sent with Send Message arrives as an alert whose subject is "Message".
+    ' A message sent with Send Message arrives as an alert whose subject is "Message".
     <Fact>
     Public Sub ASentMessage_ArrivesAsAMessageAlert()
         Dim er As String = ""
         Sta.Run(Sub()
                     Using f As New Caliber.frmSendMessage()
+                        f.Show()
                         CType(Member(f, "txtMessage"), Control).Text = "Gate code changes Monday"
-                        f.GetType().GetField("mSendList", Any).SetValue(f, New List(Of SharedObjects.ComboObj) From {New SharedObjects.ComboObj(1, "manager")})
-                        Dim args = New Object() {er}
-                        Assert.True(CBool(Invoke(f, "SendMessage", args)), CStr(args(0)))
+                        Dim tree = CType(Member(Member(f, "ucRecipients"), "tvMain"), DevExpress.XtraTreeList.TreeList)
+                        tree.Nodes(0).Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().First(Function(n) CType(n.Tag, SharedObjects.ComboObj).ID = 1).Checked = True
+                        Click(f, "btnSend")
+                        Assert.Equal(DialogResult.OK, f.DialogResult)
                     End Using
                 End Sub)
         Dim ds As New DataSet
@@ -167,7 +143,7 @@ Public Class SearchMessagesAndPaymentTypeTests
         Assert.Equal("Message", alert.MessageSubject)
     End Sub
 
-    ' Point 5. Templates: Fence Violation Notice (a violation letter) opens with Violation Letter
+    ' Templates: Fence Violation Notice (a violation letter) opens with Violation Letter
     ' ticked, and once renamed it can be saved.
     <Fact>
     Public Sub AViolationTemplate_ShowsItsUsage_AndARenameEnablesSave()
@@ -186,7 +162,7 @@ Public Class SearchMessagesAndPaymentTypeTests
                 End Sub)
     End Sub
 
-    ' Point 6. Breakdown by Posting Code on WCH-0003's Assessments ledger ($175.00 owed) shows the
+    ' Breakdown by Posting Code on WCH-0003's Assessments ledger ($175.00 owed) shows the
     ' breakdown, not "There are no outstanding charges".
     <Fact>
     Public Sub BreakdownByPostingCode_ShowsTheOwedCharges()
@@ -206,11 +182,9 @@ Public Class SearchMessagesAndPaymentTypeTests
                                                         If d Is Nothing Then Return
                                                         ticks += 1
                                                         If asked OrElse ticks > 60 Then d.Close() : Return
-                                                        ' Under Mono the ledger's worker hands its rows to no window of a test's thread: its load is run here.
-                                                        If Member(d, "SourceDT") Is Nothing Then Invoke(d, "LoadThisTransactionAccount")
                                                         If Member(d, "SourceDT") Is Nothing OrElse CType(Member(d, "SourceDT"), DataTable).Rows.Count = 0 Then Return
                                                         asked = True
-                                                        d.BeginInvoke(Sub() Invoke(d, "tsbBreakdownByPC_Click", Nothing, EventArgs.Empty))
+                                                        d.BeginInvoke(Sub() Click(d, "tsbBreakdownbyPC"))
                                                     End Sub)
                         host.Controls.Add(summary)
                         host.Show()
@@ -220,7 +194,7 @@ Public Class SearchMessagesAndPaymentTypeTests
                 End Sub)
         Assert.True(shown)
     End Sub
-    ' Point 7. Pay Selected Invoices (the Invoice Viewer, filter Ready to Pay, GL-1002 ticked; Make Payments in Pending
+    ' Pay Selected Invoices (the Invoice Viewer, filter Ready to Pay, GL-1002 ticked; Make Payments in Pending
     ' Invoice Payments) when GL-1002 is paid through Veltalix: the payment is saved as a Veltalix payment, not printed as a check.
     <Fact>
     Public Sub AVeltalixInvoicePayment_IsNotPrintedAsACheck()
@@ -266,7 +240,7 @@ Public Class SearchMessagesAndPaymentTypeTests
         Next
     End Sub
 
-    ' Point 7 (PaymentTypes): Veltalix taken into the accepted AP payment types, then Veltalix pay automation
+    ' Veltalix taken into the accepted AP payment types, then Veltalix pay automation
     ' switched on and off again in Management Company settings: the off switch takes Veltalix's type off.
     <Fact>
     Public Sub VeltalixAutomationSwitchedOff_TakesVeltalixOffTheAcceptedPaymentTypes()
@@ -277,7 +251,7 @@ Public Class SearchMessagesAndPaymentTypeTests
                         For i = 0 To list.Items.Count - 1
                             list.SetItemChecked(i, list.Items(i).ToString() = "Veltalix")
                         Next
-                        Invoke(types, "btnOK_Click", Nothing, EventArgs.Empty)
+                        Click(types, "btnOK")
                     End Using
                     Assert.Equal(512, Caliber.Globals.gMgmtCO.AcceptedPaymentTypes)
                     For Each allow In {True, False}
@@ -285,14 +259,14 @@ Public Class SearchMessagesAndPaymentTypeTests
                               f As New Caliber.frmManagementCompanySettings()
                             f.Show()
                             Member(f, "chkEnableVeltalixPayAutomation").Checked = allow
-                            Invoke(f, "btnSave_Click", Nothing, EventArgs.Empty)
+                            Click(f, "btnSave")
                         End Using
                     Next
                     Assert.Equal(0, New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr).AcceptedPaymentTypes)
                 End Sub)
     End Sub
 
-    ' Point 8. Output Queued Coupons (the coupon queue's output, into the chosen folder) for a coupon
+    ' Output Queued Coupons (the coupon queue's output, into the chosen folder) for a coupon
     ' queued for WCH-0002 of Willow Creek HOA, whose coupons are Optimal's: the Optimal coupon list is
     ' written with its line.
     <Fact>

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Owner Accounts > Send Letter, sent (issue 31, point 14): the letter goes through Word to PDF.
+' Owner Accounts > Send Letter, sent: the letter goes through Word to PDF.
 Public Class SendLetterTests
     Implements IClassFixture(Of LocalDatabase)
 

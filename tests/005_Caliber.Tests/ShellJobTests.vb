@@ -23,22 +23,6 @@ Public Class ShellJobTests
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
     End Sub
 
-    Private Shared Sub Invoke(target As Object, name As String, ParamArray args As Object())
-        target.GetType().GetMethod(name, Any).Invoke(target, args)
-    End Sub
-
-    Private Shared Function Field(Of T)(target As Object, name As String) As T
-        Dim t0 As Type = target.GetType()
-        Do Until t0 Is Nothing
-            Dim f As FieldInfo = t0.GetField(name, Any Or BindingFlags.DeclaredOnly)
-            If f IsNot Nothing Then Return CType(f.GetValue(target), T)
-            Dim p As PropertyInfo = t0.GetProperty(name, Any Or BindingFlags.DeclaredOnly)
-            If p IsNot Nothing Then Return CType(p.GetValue(target), T)
-            t0 = t0.BaseType
-        Loop
-        Throw New MissingFieldException(target.GetType().Name, name)
-    End Function
-
     ' The node captions of a tree, one "depth:caption" each, in order.
     Private Shared Function Captions(nodes As TreeListNodes, Optional depth As Integer = 0) As List(Of String)
         Dim r As New List(Of String)
@@ -72,11 +56,11 @@ Public Class ShellJobTests
                         tv.LoadControl()
                         Dim tree = Field(Of DevExpress.XtraTreeList.TreeList)(tv, "tvMain")
                         Dim toggle = Field(Of DevExpress.XtraBars.BarButtonItem)(tv, "tsbShowHideInactiveClients")
-                        If toggle.Caption = "Show Inactive Clients" Then Invoke(tv, "tsbShowHideInactiveClients_ItemClick", Nothing, Nothing)
+                        If toggle.Caption = "Show Inactive Clients" Then Click(tv, "tsbShowHideInactiveClients")
                         Assert.Equal({"0:Home", "1:Springfield Office", "2:Willow Creek HOA", "3:Willow Creek Homes", "1:Harbor View Rentals", "2:Harbor View Units", "1:Lakeside Corporate"}, Captions(tree.Nodes))
-                        Invoke(tv, "tsbShowHideInactiveClients_ItemClick", Nothing, Nothing)
+                        Click(tv, "tsbShowHideInactiveClients")
                         Assert.Equal({"0:Home", "1:Springfield Office"}, Captions(tree.Nodes))
-                        Invoke(tv, "tsbShowHideInactiveClients_ItemClick", Nothing, Nothing)
+                        Click(tv, "tsbShowHideInactiveClients")
                         Dim g As Common_Objects.Group = CType(tree.Nodes(0).Nodes(0).Nodes(0).Nodes(0).Tag, Common_Objects.Group)
                         Assert.True(Caliber.Globals.gCore.Units.LoadStubs(g))
                         Assert.Equal({"12 Willow Ln", "14 Willow Ln", "16 Willow Ln"}, g.AllUnits.Cast(Of Common_Objects.Unit).Select(Function(u) u.Address1).ToArray())

@@ -20,17 +20,6 @@ Public Class ShellJobTests2
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
     End Sub
 
-    ' A designer's control or a form's private field, by name.
-    Private Shared Function Member(owner As Object, name As String) As Object
-        Dim p As PropertyInfo = owner.GetType().GetProperty(name, Any)
-        If p IsNot Nothing Then Return p.GetValue(owner)
-        Return owner.GetType().GetField(name, Any).GetValue(owner)
-    End Function
-
-    Private Shared Sub Invoke(target As Object, name As String, ParamArray args As Object())
-        target.GetType().GetMethod(name, Any).Invoke(target, args)
-    End Sub
-
     Private ReadOnly Property Cp As CaliberData.ConnectionParameters
         Get
             Return New CaliberData.ConnectionParameters(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, SharedObjects.Globals.gUsr)
@@ -47,7 +36,7 @@ Public Class ShellJobTests2
                         Dim grid As Object = Member(f, "dgMain")
                         Dim row As DataGridViewRow = CType(grid.AllRows, IEnumerable).Cast(Of DataGridViewRow).Single(Function(r) CStr(grid.GetCellValue(r, 0)) = "[OwnerName]")
                         grid.SetCellValue(row, 1, "Ana Silva")
-                        Invoke(f, "btnSave_Click", Nothing, EventArgs.Empty)
+                        Click(f, "btnSave")
                     End Using
                     Using f As New Caliber.frmEditDemoData()
                         f.Show()

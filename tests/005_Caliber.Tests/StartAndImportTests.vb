@@ -67,6 +67,86 @@ Public Module Sta
         Dim giveUp = Date.Now.AddSeconds(30)
         Do Until condition() OrElse Date.Now > giveUp : Application.DoEvents() : Threading.Thread.Sleep(20) : Loop
     End Sub
+
+    Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+
+    ' The field or property of that name of a form or object (its own or a base type's), Nothing when it has none.
+    Public Function Member(o As Object, name As String) As Object
+        Dim t As Type = o.GetType()
+        Do Until t Is Nothing
+            Dim f = t.GetField(name, Any Or BindingFlags.DeclaredOnly)
+            If f IsNot Nothing Then Return f.GetValue(o)
+            Dim p = t.GetProperty(name, Any Or BindingFlags.DeclaredOnly)
+            If p IsNot Nothing Then Return p.GetValue(o)
+            t = t.BaseType
+        Loop
+        Return Nothing
+    End Function
+
+    Public Function Field(Of T)(o As Object, name As String) As T
+        Return CType(Member(o, name), T)
+    End Function
+
+    ' Runs the method of that name; an event handler called with no arguments gets (Nothing, EventArgs.Empty).
+    Public Function Invoke(o As Object, name As String, ParamArray args As Object()) As Object
+        Dim m = o.GetType().GetMethod(name, Any)
+        If args.Length = 0 AndAlso m.GetParameters().Length = 2 Then args = {Nothing, EventArgs.Empty}
+        Return m.Invoke(o, args)
+    End Function
+
+    ' Clicks the control of that name on a form (a button, a menu or toolbar item), as the user does.
+    Public Sub Click(o As Object, name As String)
+        Dim c As Object = If(Member(o, name), o.GetType().GetProperty(name, Any Or BindingFlags.IgnoreCase)?.GetValue(o))
+        If c Is Nothing Then Throw New MissingMemberException(o.GetType().Name, name)
+        c.PerformClick()
+    End Sub
+
+    ' The Master Bank List as its menu opens it, with the bank of the given id selected; each modal
+    ' dialog on the way goes to reply (messages are closed).
+    Public Sub WithBank(bankId As Integer, reply As Action(Of Form), work As Action(Of Caliber.frmBankManagement))
+        Using answerer As New Timer With {.Interval = 200, .Enabled = True}, f As New Caliber.frmBankManagement(False)
+            AddHandler answerer.Tick, Sub()
+                                          For Each d In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToArray()
+                                              If TypeOf d Is Caliber.frmMutualPaySettings Then reply(d) Else d.Close()
+                                          Next
+                                      End Sub
+            f.LoadForm(False)
+            f.Show()
+            Dim grid = CType(Member(f, "dgMain"), DataGridView)
+            Dim row = grid.Rows.Cast(Of DataGridViewRow)().First(Function(r) CType(r.Tag, Common_Objects.Bank).BankID = bankId)
+            grid.CurrentCell = row.Cells(0)
+            row.Selected = True
+            work(f)
+        End Using
+    End Sub
+
+    ' Saves the bank chosen on the Master Bank List (its routing number one the check writer takes).
+    Public Sub SaveBank(f As Form)
+        CType(Member(f, "txtCheckingRoutingNumber"), Control).Text = "021000021"
+        CType(Member(f, "txtFractional"), Control).Text = ""
+        Click(f, "btnSave")
+    End Sub
+
+    ' A key pressed on the control that has the focus, as the window system hands it the key's down and up.
+    Public Sub PressKey(c As Control, key As Keys)
+        c.Focus()
+        GetType(Control).GetMethod("OnKeyDown", Any).Invoke(c, {New KeyEventArgs(key)})
+        GetType(Control).GetMethod("OnKeyUp", Any).Invoke(c, {New KeyEventArgs(key)})
+    End Sub
+
+    ' Answers each message box or dialog open: its OK or Yes button.
+    Public Sub Answer()
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToArray()
+            f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Visible AndAlso {"OK", "Yes"}.Contains(b.Text.Replace("&", "")))?.PerformClick()
+        Next
+    End Sub
+
+    ' A timer (200 ms) that hands each dialog open to reply.
+    Public Function Answer(reply As Action(Of Form)) As Timer
+        Dim t As New Timer With {.Interval = 200, .Enabled = True}
+        AddHandler t.Tick, Sub() Array.ForEach(Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Visible AndAlso d.Modal).ToArray(), reply)
+        Return t
+    End Function
 End Module
 
 ' The program's start as My.Application runs it: the splash screen, then the main window.

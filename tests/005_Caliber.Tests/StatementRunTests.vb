@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Statements (issue 32, point 16): Create Statements (frmRunStatements) run as a user runs it, on
+' Statements: Create Statements (frmRunStatements) run as a user runs it, on
 ' the sample book: First Community Bank, Willow Creek HOA ticked, statement holds ignored (its two
 ' owing homes draft by ACH), every transaction account, the proposed dates; the dialogs it opens
 ' are answered as a user does.
@@ -21,10 +21,6 @@ Public Class StatementRunTests
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
         Caliber.Globals.gCore.LoadStubs()
     End Sub
-
-    Private Shared Function Member(o As Object, name As String) As Object
-        Return o.GetType().GetField(name, Any)?.GetValue(o)
-    End Function
 
     ' The transaction accounts: all; the dates: as proposed; the output folder: the one given; a message: OK or Yes.
     Private Shared Sub Answer(Optional folder As String = "")
@@ -72,7 +68,7 @@ Public Class StatementRunTests
         Assert.DoesNotContain("WCH-0001", shown)
     End Sub
 
-    ' Coupons (issue 32, point 17): Create Coupons (frmRunCoupons) for Willow Creek HOA's quarterly
+    ' Coupons: Create Coupons (frmRunCoupons) for Willow Creek HOA's quarterly
     ' assessment from 1/1/2026, ACH homes included, into a chosen folder: the association's coupon
     ' type (Optimal) writes its coupon list, a line for each home.
     <Fact>

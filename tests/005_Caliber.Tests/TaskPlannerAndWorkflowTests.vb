@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Jobs that stopped under Mono or on a join the program lacked (issue 34): the daily task planner and
+' Jobs that stopped under Mono or on a join the program lacked: the daily task planner and
 ' the master AP workflow, through their own forms, behind the edition check.
 Public Class TaskPlannerAndWorkflowTests
     Implements IClassFixture(Of LocalDatabase)
@@ -20,22 +20,12 @@ Public Class TaskPlannerAndWorkflowTests
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
     End Sub
 
-    Private Shared Function Invoke(target As Object, name As String, ParamArray args As Object()) As Object
-        Return target.GetType().GetMethod(name, Any).Invoke(target, args)
-    End Function
-
-    ' A field, or a control the Designer declared WithEvents (a property).
-    Private Shared Function Field(Of T)(target As Object, name As String) As T
-        Dim f As FieldInfo = target.GetType().GetField(name, Any)
-        Return CType(If(f IsNot Nothing, f.GetValue(target), target.GetType().GetProperty(name, Any).GetValue(target)), T)
-    End Function
-
     ' Daily tasks (frmTaskViewer): the planner draws and lists the user's two tasks of the day, and a
     ' status that completes, chosen from its task menu, completes the selected one alone.
     <Fact>
     Public Sub TaskPlanner_ShowsTwoTasksAndCompletesOne()
         Dim er As String = ""
-        Dim home As String = IO.Path.Combine(IO.Path.GetTempPath(), "issue34-" & Guid.NewGuid().ToString("N"))
+        Dim home As String = IO.Path.Combine(IO.Path.GetTempPath(), "taskplanner-" & Guid.NewGuid().ToString("N"))
         Dim oldHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
         IO.Directory.CreateDirectory(home)
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", home)
@@ -80,7 +70,7 @@ Public Class TaskPlannerAndWorkflowTests
                         ed.Show()
                         Dim uc = Field(Of APForms.UserControls.ucAPEditWFProcess)(ed, "ucEditor")
                         Field(Of Control)(uc, "txtProcessName").Text = name
-                        Invoke(uc, "btnAddStage_Click", Nothing, EventArgs.Empty)
+                        Click(uc, "btnAddStage")
                         uc.APWFProcess.Stages(1).StageName = "Board approval" ' typed into the new stage's cell
                         Field(Of Button)(ed, "btnOK").PerformClick()
                         Assert.Equal(DialogResult.OK, ed.DialogResult)
@@ -105,7 +95,7 @@ Public Class TaskPlannerAndWorkflowTests
                         f.Show()
                         Field(Of Control)(f, "txtUsername").Text = "agent.maria"
                         Field(Of Control)(f, "txtPassword").Text = "Rooftop-7"
-                        Invoke(f, "btnSave_Click", Nothing, EventArgs.Empty)
+                        Click(f, "btnSave")
                     End Using
                 End Sub)
         Dim p = Common_Objects.CommonFunctions.GetIntegrationPartner(3, mDB.Data, Nothing)
@@ -116,7 +106,7 @@ Public Class TaskPlannerAndWorkflowTests
     ' that holds its content.
     <Fact>
     Public Sub EmailDroppedOnANotesDocuments_IsSavedWithItsContent()
-        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "issue34-" & Guid.NewGuid().ToString("N").Substring(0, 6) & ".eml")
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "taskplanner-" & Guid.NewGuid().ToString("N").Substring(0, 6) & ".eml")
         IO.File.WriteAllText(file, "Subject: Gate" & vbCrLf & vbCrLf & "The gate is broken.")
         Dim docs As New List(Of CommonClasses.Document), er As String = ""
         Sta.Run(Sub()

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Administration jobs that stopped on good input (issue 47): templates, the checked client lists, the portal's
+' Administration jobs that stopped on good input: templates, the checked client lists, the portal's
 ' payment providers, Advanced Automation through the task agent stand-in, and global alerts.
 Public Class TemplatesAndAutomationTests
     Implements IClassFixture(Of LocalDatabase)
@@ -20,16 +20,6 @@ Public Class TemplatesAndAutomationTests
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
         Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
     End Sub
-
-    Private Shared Function Invoke(target As Object, name As String, ParamArray args As Object()) As Object
-        Return target.GetType().GetMethod(name, Any).Invoke(target, args)
-    End Function
-
-    ' A field, or a control the Designer declared WithEvents (a property).
-    Private Shared Function Field(Of T)(target As Object, name As String) As T
-        Dim f As FieldInfo = target.GetType().GetField(name, Any)
-        Return CType(If(f IsNot Nothing, f.GetValue(target), target.GetType().GetProperty(name, Any).GetValue(target)), T)
-    End Function
 
     ' A user's tick on a checked list: the check box of the list's item.
     Private Shared Sub Tick(list As DevExpress.XtraEditors.CheckedListBoxControl, index As Integer, value As Boolean)
@@ -79,7 +69,7 @@ Public Class TemplatesAndAutomationTests
                         Field(Of DevExpress.XtraEditors.CheckEdit)(f, "chkUncheckAll").Checked = True
                         Dim list = Field(Of DevExpress.XtraEditors.CheckedListBoxControl)(f, "clbClients")
                         Tick(list, 1, True)
-                        Invoke(f, "btnOK_Click", Nothing, EventArgs.Empty)
+                        Click(f, "btnOK")
                         Assert.Equal({CType(list.Items(1).Value, SharedObjects.ComboObj).ID}, f.SelectedClients.Cast(Of Integer)().ToArray())
                     End Using
                 End Sub)
@@ -117,7 +107,7 @@ Public Class TemplatesAndAutomationTests
                             Using f As New Caliber.frmTaskAgentPaymentsJob(agent, job.Id, Caliber.TaskAgentJobType.ApplicationOfPaymentsJob)
                                 f.Show()
                                 Field(Of Control)(f, "txtName").Text = job.Name
-                                Invoke(f, "btnSave_Click", Nothing, EventArgs.Empty)
+                                Click(f, "btnSave")
                                 Assert.Equal(DialogResult.OK, f.DialogResult)
                             End Using
                         Next

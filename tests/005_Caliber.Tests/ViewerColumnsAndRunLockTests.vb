@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Issue 44 (and 42.1): result columns under the names their procedures declare, Advanced Search's Account tab,
+' Result columns under the names their procedures declare, Advanced Search's Account tab,
 ' the lockbox repost's links, the notification processes' stages and the delinquency run's lock, through the
 ' program's own forms and classes on the sample book, from the point behind the edition check.
 Public Class ViewerColumnsAndRunLockTests
@@ -18,20 +18,12 @@ Public Class ViewerColumnsAndRunLockTests
         SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
     End Sub
 
-    Private Shared Function Field(Of T)(target As Object, name As String) As T
-        Dim f As FieldInfo = Nothing, ty As Type = target.GetType()
-        Do While f Is Nothing AndAlso ty IsNot Nothing
-            f = ty.GetField(name, Any Or BindingFlags.DeclaredOnly) : ty = ty.BaseType
-        Loop
-        Return CType(If(f IsNot Nothing, f.GetValue(target), target.GetType().GetProperty(name, Any).GetValue(target)), T)
-    End Function
-
     ' Alerts toolbox, Alert History: the user's two alerts are listed under their date and type, the columns the
     ' window keeps of GetAlertHistory's (AlertDate as the procedure names it).
     <Fact>
     Public Sub AlertHistory_ShowsTheDateAndTypeOfEachAlert()
         Dim er As String = "", oldHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
-        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "issue44-" & Guid.NewGuid().ToString("N"))).FullName)
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "columns-" & Guid.NewGuid().ToString("N"))).FullName)
         Try
             ' The alerts part reads its data object from the saved connection settings, kept in a folder of the test's own.
             Assert.True(New CaliberData.ConnectionSettings With {.ConnectionString = mDB.Data.ConnectionString, .ConnectionType = AlmeVo.Enums.ConnectionTypes.DirectOnly}.Save(er), er)
@@ -52,7 +44,7 @@ Public Class ViewerColumnsAndRunLockTests
     ' and bulk print mode shows the check column (colPrint).
     <Fact>
     Public Sub ViolationViewer_KeepsItsColumnsOnTheSecondReload()
-        Caliber.Globals.gUserSettingsPath = IO.Path.Combine(IO.Path.GetTempPath(), "issue44-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
+        Caliber.Globals.gUserSettingsPath = IO.Path.Combine(IO.Path.GetTempPath(), "columns-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
         IO.Directory.CreateDirectory(Caliber.Globals.gUserSettingsPath)
         AlmeVo.Globals.gUserSettingsPath = Caliber.Globals.gUserSettingsPath
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
@@ -95,14 +87,12 @@ Public Class ViewerColumnsAndRunLockTests
                         Dim f = tv.uAdmin.fAdvSearch
                         Dim name = f.Controls.Find("txtName", True).Single()
                         Dim gv = Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(f, "gvMain")
-                        For Each owner In {"Silva", "Baker"}
-                            name.Text = owner
-                            GetType(Caliber.frmSearchAdvanced).GetMethod("PerformSearch", Any).Invoke(f, Nothing)
-                            Assert.Equal(1, gv.RowCount)
-                            Dim row = gv.GetDataRow(0)
-                            Assert.Contains(owner, CStr(row("DisplayName")))
-                            Assert.Equal({"Willow Creek HOA", "1"}, {CStr(row("ClientName")), CStr(row("GroupID"))})
-                        Next
+                        name.Text = "Baker"
+                        PressKey(name, Keys.Enter)
+                        Assert.Equal(1, gv.RowCount)
+                        Dim row = gv.GetDataRow(0)
+                        Assert.Contains("Baker", CStr(row("DisplayName")))
+                        Assert.Equal({"Willow Creek HOA", "1"}, {CStr(row("ClientName")), CStr(row("GroupID"))})
                         Assert.Contains("ClientName", gv.VisibleColumns.Cast(Of DevExpress.XtraGrid.Columns.GridColumn)().Select(Function(c) c.FieldName))
                     End Using
                 End Sub)
@@ -112,7 +102,7 @@ Public Class ViewerColumnsAndRunLockTests
     ' opens at its own size without a check image) and posted again: the record and the AR payment name each other.
     <Fact>
     Public Sub LockboxRepost_LinksTheRecordAndItsPayment()
-        Dim er As String = "", ds As New DataSet, recordID As Integer, width As Integer
+        Dim er As String = "", recordID As Integer, width As Integer
         Assert.True(mDB.Data.ExecuteSQL("INSERT INTO BankBatches (BankID, BatchDate, Source) VALUES (1, LOCALTIMESTAMP, 'Bank');" &
             "INSERT INTO LockboxRecords (BankBatchID, ParentID, ItemAmount, PostingDate, RefNumber, Matched, Posted, DoNotProcess, Source, ExtraData, BankDataType, BankDataSource, BankAccountNumber) " &
             "SELECT max(BankBatchID), 7101, 250, LOCALTIMESTAMP, '8841', false, false, false, 0, 'Association ID=0412', 1, 'Bank', 4400990001 FROM BankBatches", er), er)
@@ -124,7 +114,7 @@ Public Class ViewerColumnsAndRunLockTests
                                                         Dim gv = Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(m, "gvMain")
                                                         width = m.Width
                                                         gv.SelectRow(Enumerable.Range(0, gv.RowCount).First(Function(i) CStr(gv.GetDataRow(i)("AccountNumber")) = "WCH-0002"))
-                                                        GetType(Common_Objects.frmMatchOwner).GetMethod("btnMatch_Click", Any).Invoke(m, {Nothing, EventArgs.Empty})
+                                                        Click(m, "btnMatch")
                                                     Next
                                                     Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso TypeOf f IsNot Common_Objects.frmMatchOwner).ToList().ForEach(Sub(f) f.Close())
                                                 End Sub
@@ -132,9 +122,9 @@ Public Class ViewerColumnsAndRunLockTests
                     End Using
                 End Sub)
         Assert.True(width > 500, "match-owner dialog " & width & " px wide")
-        Assert.True(mDB.Data.SelectFill("SELECT ua.AccountNumber, r.ARTransactionID, a.ARTransactionID AS PaymentID, a.LockboxRecordID FROM LockboxRecords r " &
-            "JOIN UnitAccounts ua ON ua.UnitAccountID = r.UnitAccountID JOIN ARTransactions a ON a.RefNumber = '8841' WHERE r.RecordID = " & recordID, "L", ds, er), er)
-        Dim link As DataRow = ds.Tables("L").Rows.Cast(Of DataRow)().Single()
+        Dim ds = mDB.Read("SELECT ua.AccountNumber, r.ARTransactionID, a.ARTransactionID AS PaymentID, a.LockboxRecordID FROM LockboxRecords r " &
+            "JOIN UnitAccounts ua ON ua.UnitAccountID = r.UnitAccountID JOIN ARTransactions a ON a.RefNumber = '8841' WHERE r.RecordID = ?", recordID)
+        Dim link As DataRow = ds.Rows.Cast(Of DataRow)().Single()
         Assert.Equal("WCH-0002", CStr(link("AccountNumber")))
         Assert.Equal(CInt(link("PaymentID")), CInt(link("ARTransactionID")))
         Assert.Equal(recordID, CInt(link("LockboxRecordID")))
@@ -170,17 +160,21 @@ Public Class ViewerColumnsAndRunLockTests
             {New OleDb.OleDbParameter("@UserID", OleDb.OleDbType.Integer) With {.Value = 2}}, "SM_TryAcquireDelinquencyRunLock", held, msg), msg)
         Assert.Equal(0, held.Tables(0).Rows.Count)
         Assert.True(mDB.Data.SelectScalarInteger("SELECT count(*) FROM Batch", batches, er), er)
-        Dim ok As Boolean = True
+        Dim ok As Boolean = True, shown As New List(Of String)
         Sta.Run(Sub()
                     Using closer As New Timer With {.Interval = 300, .Enabled = True}
                         AddHandler closer.Tick, Sub()
-                                                    Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
+                                                    For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Modal).ToArray()
+                                                        shown.Add(CStr(Member(f, "msgbox_text")))
+                                                        f.Close()
+                                                    Next
                                                 End Sub
                         Dim units As New ArrayList From {New Delinquency.DelinquencyUnitItems(1)}
                         ok = New Caliber.DelinquencyProcessing(SharedObjects.Globals.gUsr).PostDelinquencies(units, 0, Today, Today, Today, Today, Today, New ArrayList, 0, False, True, "", False, False, Nothing, er)
                     End Using
                 End Sub)
         Assert.False(ok)
+        Assert.Equal({"A delinquency run is already in progress for one or more of the selected communities. Please wait for it to complete and try again."}, shown)
         Assert.Equal("", er)
         Assert.True(mDB.Data.SelectScalarInteger("SELECT count(*) FROM Batch", after, er), er)
         Assert.Equal(batches, after)

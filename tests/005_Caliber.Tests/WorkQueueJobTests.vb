@@ -19,10 +19,6 @@ Public Class WorkQueueJobTests
         GetType(Architectural.ARCProcessX).Assembly.GetType("Architectural.Globals").GetProperty("DT").SetValue(Nothing, mDB.Data)
     End Sub
 
-    Private Shared Function Field(owner As Object, name As String) As Object
-        Return owner.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(owner)
-    End Function
-
     ' Notes (frmNote): a note saved on an account opens in the note form with its text and author.
     <Fact>
     Public Sub ASavedNote_OpensInTheNoteForm()
@@ -38,7 +34,7 @@ Public Class WorkQueueJobTests
         Assert.True(n.NoteID > 0)
         Sta.Run(Sub()
                     Using f As New Notes.frmNote(n.NoteID, True, AlmeVo.Enums.NoteTypes.PrimaryContact, False, 0)
-                        Dim loaded = CType(Field(f, "curNote"), CommonClasses.Note)
+                        Dim loaded = CType(Member(f, "curNote"), CommonClasses.Note)
                         Assert.Equal(n.NoteID, loaded.NoteID)
                         Assert.Equal("Gate code changed", loaded.NoteText)
                         Assert.False(String.IsNullOrEmpty(loaded.Author))
@@ -102,7 +98,7 @@ Public Class WorkQueueJobTests
                     Using f As New Tasks.frmTaskViewer(1, True, "Caliber", False)
                         Dim args = New Object() {"", False}
                         Assert.True(CBool(GetType(Tasks.frmTaskViewer).GetMethod("LoadTasks", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, args)), CStr(args(0)))
-                        Dim list = CType(Field(f, "mTaskList"), List(Of Tasks.Task))
+                        Dim list = CType(Member(f, "mTaskList"), List(Of Tasks.Task))
                         Assert.Contains(list, Function(x) x.TaskID = t.TaskID AndAlso x.TaskName = "Call the roofer")
                     End Using
                 End Sub)

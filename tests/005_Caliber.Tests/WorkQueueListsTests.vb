@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Issue 31's work queues and reports whose forms hand the procedure T-SQL text to run, through the
+' Work queues and reports whose forms hand the procedure T-SQL text to run, through the
 ' program's own forms on the sample book, from the point behind the edition check.
 Public Class WorkQueueListsTests
     Implements IClassFixture(Of LocalDatabase)
@@ -27,10 +27,6 @@ Public Class WorkQueueListsTests
         srv.Close()
         ReportGenUtility.Functions.KillSRV()
         Return html
-    End Function
-
-    Private Shared Function Member(f As Object, name As String) As Object
-        Return f.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(f)
     End Function
 
     ' Memorized Maintenance Items (frmRecurringWorkOrders): opened with every association and

@@ -11,7 +11,7 @@ namespace EmailFactory.Tests
         [Fact]
         public void LocalSettingsSavedOnANewProfileAreReadBack()
         {
-            string home = Path.Combine(Path.GetTempPath(), "issue34-mail-" + Guid.NewGuid().ToString("N"));
+            string home = Path.Combine(Path.GetTempPath(), "local-mail-" + Guid.NewGuid().ToString("N"));
             string oldHome = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME");
             Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", home);
             try

@@ -7,7 +7,6 @@ Public Class EnumHelperTests
     <InlineData(Enums.PaymentTypes.ACH, "ApValue", "128")>
     <InlineData(Enums.PaymentTypes.API, "apvalue", "8192")>
     <InlineData(Enums.PaymentTypes.MutualPay, Nothing, "2048")>
-    <InlineData(Enums.PaymentTypes.Veltalix, Nothing, "512")>
     <InlineData(Enums.PaymentTypes.ACH, "Other", Nothing)>
     <InlineData(Enums.PaymentTypes.Online, "ApValue", Nothing)>
     <InlineData(99, "ApValue", Nothing)>

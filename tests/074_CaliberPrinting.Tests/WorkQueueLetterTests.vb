@@ -3,7 +3,7 @@ Imports AlmeVo.Enums
 Imports CaliberPrinting
 Imports Xunit
 
-' Issue 44, points 5 and 8: the letters of the work queues as the print engine generates them from
+' The letters of the work queues as the print engine generates them from
 ' the job items the violation form and the architectural processing hand it, on the sample book.
 Public Class WorkQueueLetterTests
     Implements IClassFixture(Of LocalDatabase)

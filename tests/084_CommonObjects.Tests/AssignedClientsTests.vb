@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports Xunit
 
 ' The client picker of 1099/1096 and the AP runs (frmClientSelect) over LoadAllAssignedClients
-' (issue 31): each association is listed, corporate accounting ones only when the company allows them.
+': each association is listed, corporate accounting ones only when the company allows them.
 Public Class AssignedClientsTests
     Implements IClassFixture(Of LocalDatabase)
 

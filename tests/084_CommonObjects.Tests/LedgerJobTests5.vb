@@ -1,6 +1,6 @@
 Imports Xunit
 
-' Ledger jobs of issue 32 (banks) through the program's own classes, on the sample book.
+' Ledger jobs of banks through the program's own classes, on the sample book.
 Public Class LedgerJobTests5
     Implements IClassFixture(Of LocalDatabase)
 

@@ -2,10 +2,9 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Issue 43, what was left of points 3, 4 and 5: Templates > New makes the first escrow letter template and opens it in the
-' editor; the text typed into a template's document in Templates > Edit Template is stored with its field codes; a client
-' chosen in the Journal Entry Batch grid's new row is taken from the second row on.
-Public Class TemplateEditorAndBatchClientTests
+' Templates > New makes the first escrow letter template and opens it in the editor; the text typed into a template's
+' document in Templates > Edit Template is stored with its field codes.
+Public Class TemplateEditorTests
     Implements IClassFixture(Of LocalDatabase)
 
     Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
@@ -24,11 +23,6 @@ Public Class TemplateEditorAndBatchClientTests
         Caliber.Globals.gUserSettingsPath = StaticObjects.Classes.UnifiedUserSettingsPath.gUnifiedUserSettingsPath
         IO.Directory.CreateDirectory(Caliber.Globals.gUserSettingsPath & "Templates")
     End Sub
-
-    Private Shared Function Field(Of T)(target As Object, name As String) As T
-        Dim f As FieldInfo = target.GetType().GetField(name, Any)
-        Return CType(If(f IsNot Nothing, f.GetValue(target), target.GetType().GetProperty(name, Any).GetValue(target)), T)
-    End Function
 
     Private Shared Function Nodes(list As IEnumerable) As IEnumerable(Of DevExpress.XtraTreeList.Nodes.TreeListNode)
         Return list.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().SelectMany(Function(n) {n}.Concat(Nodes(n.Nodes)))
@@ -49,8 +43,8 @@ Public Class TemplateEditorAndBatchClientTests
         Next
     End Sub
 
-    ' Templates > New on a usage category, for the first escrow document template: it is saved, and its blank document
-    ' opens in the editor (the first template of a usage no template had yet stopped the save with NullReferenceException).
+    ' Templates > New on a usage category, for the first escrow document template of that usage: it is saved, and its
+    ' blank document opens in the editor.
     <Fact>
     Public Sub TemplatesNew_FirstEscrowTemplate_IsSavedAndOpensInTheEditor()
         Dim opened As Boolean = False
@@ -97,28 +91,4 @@ Public Class TemplateEditorAndBatchClientTests
         Assert.True(mDB.Data.DownloadObject(bin, "Templates", "TemplateID", "DocBLOB", t.TemplateID, er), er)
         Assert.Contains("Escrow status for [OwnerName\v fc:", Text.Encoding.Default.GetString(bin))
     End Sub
-
-    ' Enter Journal Entry Batch: a client chosen in the grid's new row after the first two (a Willow Creek HOA entry and its
-    ' balancing line) is taken, its code filled in, as the user picks it in the row's Client list and leaves the cell.
-    <Fact>
-    Public Sub JournalEntryBatch_ClientChosenInALaterNewRow_IsTaken()
-        Dim code As Object = Nothing
-        Sta.Run(Sub()
-                    Using f As New Caliber.frmMultiJEs()
-                        f.Show()
-                        Application.DoEvents()
-                        Dim grid = Field(Of DataGridView)(f, "_dgMain")
-                        For Each client In {"Willow Creek HOA", "Willow Creek HOA", "Harbor View Rentals"}
-                            grid.CurrentCell = grid.Rows(grid.NewRowIndex).Cells(0)
-                            grid.BeginEdit(True)
-                            CType(grid.EditingControl, ComboBox).SelectedItem = client
-                            grid.EndEdit()
-                            Application.DoEvents()
-                        Next
-                        code = grid.Rows(grid.NewRowIndex - 1).Cells(1).Value
-                    End Using
-                End Sub)
-        Assert.Equal("HVR", code)
-    End Sub
-
 End Class
