@@ -100,7 +100,7 @@ Public Class BulkPrintAndLockboxRepostTests
                                                         Dim carter = Enumerable.Range(0, gv.RowCount).Where(Function(i) CStr(gv.GetDataRow(i)("AccountNumber")) = "WCH-0001").DefaultIfEmpty(-1).First()
                                                         If carter < 0 Then m.Close() : Continue For
                                                         gv.SelectRow(carter)
-                                                        GetType(Common_Objects.frmMatchOwner).GetMethod("btnMatch_Click", Any).Invoke(m, {Nothing, EventArgs.Empty})
+                                                        Click(m, "btnMatch")
                                                     Next
                                                     Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso TypeOf f IsNot Common_Objects.frmMatchOwner).ToList().ForEach(Sub(f) f.Close())
                                                 End Sub
@@ -139,7 +139,7 @@ Public Class BulkPrintAndLockboxRepostTests
                                                     Next
                                                     For Each d In Application.OpenForms.OfType(Of Caliber.frmBulkPrintFilter)().ToArray()
                                                         showBatch = Field(Of Boolean)(d, "bShowPrintBatch")
-                                                        GetType(Caliber.frmBulkPrintFilter).GetMethod("btnContinue_Click", Any).Invoke(d, {Nothing, EventArgs.Empty})
+                                                        Click(d, "btnContinue")
                                                     Next
                                                     Application.OpenForms.Cast(Of Form)().Where(Function(f) (f.Modal AndAlso TypeOf f IsNot Caliber.frmAction) OrElse TypeOf f Is Common_Objects.frmStatus).ToList().ForEach(Sub(f) f.Close())
                                                 End Sub

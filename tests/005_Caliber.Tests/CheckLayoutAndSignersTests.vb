@@ -53,7 +53,7 @@ Public Class CheckLayoutAndSignersTests
         Sta.Run(Sub()
                     Using answer = Answerer(), f As New Caliber.frmCheckLayout
                         f.Show()
-                        GetType(Caliber.frmCheckLayout).GetMethod("btnSave_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
+                        Click(f, "btnSave")
                     End Using
                 End Sub)
         Assert.Equal({"Wide Check"}, Fill("SELECT Name FROM CheckSettings").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray())

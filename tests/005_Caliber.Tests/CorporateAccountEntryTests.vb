@@ -60,7 +60,7 @@ Public Class CorporateAccountEntryTests
                     closer.Start()
                     Using f As New Caliber.frmMCBTransactionAccount(3)
                         f.LoadForm(2, tacct, True)
-                        f.GetType().GetMethod("AddNewEntryToolStripMenuItem_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f, EventArgs.Empty})
+                        Click(f, "AddNewEntryToolStripMenuItem")
                     End Using
                     closer.Stop()
                 End Sub)

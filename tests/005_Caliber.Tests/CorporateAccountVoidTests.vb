@@ -89,7 +89,7 @@ Public Class CorporateAccountVoidTests
         Dim invoiceID As Integer, listed As New List(Of Decimal)
         WithAccountForm(Sub(f)
                             ' Add New Entry, posted to the client AP: the charge and its invoice to the corporate payee.
-                            f.GetType().GetMethod("AddNewEntryToolStripMenuItem_Click", Flags).Invoke(f, {f, EventArgs.Empty})
+                            Click(f, "AddNewEntryToolStripMenuItem")
                             f.GetType().GetMethod("LoadTransactionAccount_THREADED", Flags).Invoke(f, Nothing)
                             invoiceID = Shown(f).Max(Function(t) t.RefundInvoiceID)
                             ClickOnRow(f, Shown(f).FindIndex(Function(t) t.RefundInvoiceID = invoiceID), "VoidEntryToolStripMenuItem_Click")

@@ -47,7 +47,7 @@ Public Class CorporateBillingRunTests
                                                 Next
                                                 GetType(CalveNix.frmMCBRunBilling).GetMethod("UpdateTotalsLabels", Any).Invoke(f, Nothing)
                                                 total = f.Controls.Find("lblTotalAmount", True).Select(Function(c) c.Text).FirstOrDefault()
-                                                GetType(CalveNix.frmMCBRunBilling).GetMethod("btnSave_Click", Any).Invoke(f, {f, EventArgs.Empty})
+                                                Click(f, "btnSave")
                                                 f.Close()
                                             End Sub
                     Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
@@ -59,7 +59,7 @@ Public Class CorporateBillingRunTests
                         GetType(Caliber.frmMain).GetProperty("mAdmin", Any).SetValue(Caliber.Globals.fMain, tv.uAdmin)
                         tv.LoadControl()
                         If CType(GetType(Caliber.frmDXMainTreeView).GetProperty("tsbShowHideInactiveClients", Any).GetValue(tv), DevExpress.XtraBars.BarButtonItem).Caption = "Show Inactive Clients" Then
-                            GetType(Caliber.frmDXMainTreeView).GetMethod("tsbShowHideInactiveClients_ItemClick", Any).Invoke(tv, {Nothing, Nothing})
+                            Click(tv, "tsbShowHideInactiveClients")
                         End If
                         Dim tree = CType(GetType(Caliber.frmDXMainTreeView).GetProperty("tvMain", Any).GetValue(tv), DevExpress.XtraTreeList.TreeList)
                         tree.FocusedNode = tree.Nodes(0).Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().First(Function(n) TypeOf n.Tag Is Common_Objects.Client AndAlso CType(n.Tag, Common_Objects.Client).ClientID = 2)
@@ -68,7 +68,7 @@ Public Class CorporateBillingRunTests
                         Dim records = GetType(Caliber.ucCompany).GetProperty("fBR", Any).GetValue(company)
                         closer.Start()
                         runner.Start()
-                        records.GetType().GetMethod("bbiRun_ItemClick", Any).Invoke(records, {Nothing, Nothing})
+                        Click(records, "bbiRun")
                         closer.Stop()
                     End Using
                 End Sub)

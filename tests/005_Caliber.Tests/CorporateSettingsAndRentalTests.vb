@@ -39,7 +39,7 @@ Public Class CorporateSettingsAndRentalTests
         Sta.Run(Sub()
                     Using f As New Caliber.frmChangeCorpClientAccountingInfo(False), t = Answer(Sub(d) d.Close())
                         f.Show()
-                        f.GetType().GetMethod("btnSave_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
+                        Click(f, "btnSave")
                         Assert.Equal(DialogResult.OK, f.DialogResult)
                     End Using
                 End Sub)
@@ -59,7 +59,7 @@ Public Class CorporateSettingsAndRentalTests
                         CType(Member(f, "chkDate"), ControlsLib.TGCheckBox).Checked = True
                         CType(Member(f, "rDateLong"), RadioButton).Checked = True
                         CType(Member(f, "dpDate"), ControlsLib.BMDatePicker).Value = #3/2/2026#
-                        f.GetType().GetMethod("btnNext_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
+                        Click(f, "btnNext")
                         Dim sw = Stopwatch.StartNew()
                         Do Until CBool(Member(f, "mReportResult")) OrElse CStr(Member(f, "mReportErMsg")) <> "" OrElse sw.Elapsed.TotalSeconds > 60
                             Threading.Thread.Sleep(100)
@@ -97,7 +97,7 @@ Public Class CorporateSettingsAndRentalTests
                                          d.Close()
                                      End Sub)
                         f.Show()
-                        f.GetType().GetMethod("NewNote", Any).Invoke(f, Nothing)
+                        Click(f, "tsbNewNoteDX")
                     End Using
                     fm.GetType().GetMethod("uAdmin_RaiseToolboxPanel", Any).Invoke(fm, {AlmeVo.Enums.Dashboards.MainAccount, Drawing.Point.Empty})
                     toolboxes = fm.ToolboxMenu.clstToolboxes.Items.Cast(Of Object)().Select(Function(i) i.ToString()).ToArray()
@@ -117,7 +117,7 @@ Public Class CorporateSettingsAndRentalTests
                     Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(Caliber.Globals.gCore.Clients.Cast(Of Common_Objects.Client)().First(Function(c) c.ClientID = 2))
                     Using host As New Form(), f As New Caliber.frmReports(0, AlmeVo.Enums.ReportsToolboxTypes.ClientLevel),
                           t = Answer(Sub(d)
-                                         If TypeOf d Is Common_Objects.frmReportOptionsCC Then d.GetType().GetMethod("btnOK_Click", Any).Invoke(d, {Nothing, EventArgs.Empty}) Else d.Close()
+                                         If TypeOf d Is Common_Objects.frmReportOptionsCC Then Click(d, "btnOK") Else d.Close()
                                      End Sub)
                         host.Controls.Add(f)
                         host.Show()

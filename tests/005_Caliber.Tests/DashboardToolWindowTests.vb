@@ -109,7 +109,7 @@ Public Class DashboardToolWindowTests
                         Dim row = grid.AllRows.Single(Function(r) CType(r.Tag, CommonClasses.Note).NoteID = note.NoteID)
                         Assert.Equal("Maria Lopez", CStr(grid.GetCellValue(row, 3)))
                         grid.SelectRow(row)
-                        f.GetType().GetMethod("bbiDeleteNOte_ItemClick", Any).Invoke(f, {Nothing, Nothing})
+                        Click(f, "bbiDeleteNOte")
                         Assert.DoesNotContain(grid.AllRows, Function(r) CType(r.Tag, CommonClasses.Note).NoteID = note.NoteID)
                     End Using
                 End Sub)

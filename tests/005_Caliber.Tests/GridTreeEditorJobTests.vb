@@ -101,7 +101,7 @@ Public Class GridTreeEditorJobTests
                         Type(grid, 1, 4, "1")
                         Assert.Equal("$0.00", CType(Member(f, "lblBalance"), Label).Text)
                         Dim closer = CloseDialogsAsTheyCome()
-                        GetType(Caliber.frmJournalEntryDX).GetMethod("btnSave_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
+                        Click(f, "btnSave")
                         closer.Stop()
                     End Using
                 End Sub)
@@ -145,7 +145,7 @@ Public Class GridTreeEditorJobTests
                     Using f As New SharedObjects.frmSelectDate(True, #1/1/1900#, 0)
                         f.Show()
                         CType(Member(f, "mcMain"), MonthCalendar).SetDate(#3/10/2026#)
-                        GetType(SharedObjects.frmSelectDate).GetMethod("btnSave_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
+                        Click(f, "btnSave")
                         Assert.Equal(DialogResult.OK, f.DialogResult)
                         Assert.Equal(#3/10/2026#, f.SelectedDate)
                     End Using

@@ -40,7 +40,7 @@ Public Class LetterSetupAndWorkOrderTests
                         f.Show()
                         Member(f, "cboNPCompliance").Text = "Courtesy letters"
                         Member(f, "cbPortalViolationsViewable").Checked = True
-                        f.GetType().GetMethod("btnSave_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
+                        Click(f, "btnSave")
                     End Using
                     Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(Caliber.Globals.gCore.GetObjectFromIDFull(DataCore.Core.MainObjectTypes.Client, 1))
                     Using f As New Caliber.frmChangeClientDetailsInfo(Caliber.Globals.gCore.CurrentClientFull)
@@ -65,7 +65,7 @@ Public Class LetterSetupAndWorkOrderTests
                         f.Show()
                         Member(f, "cboCategories").Text = "Plumbing"
                         Member(f, "cboItems").Text = "Leaking pipe"
-                        f.GetType().GetMethod("btnSave_Click", Any).Invoke(f, {Member(f, "btnSave"), EventArgs.Empty})
+                        Click(f, "btnSave")
                         Dim shown = CType(Member(f, "txtWorkOrderNumber"), Control).Text
                         Assert.StartsWith("WCH-WCH-" & Now.Year & "-", shown)
                         Dim id = CType(f.GetType().GetField("curProblem", Any).GetValue(f), Common_Objects.MaintenanceProblem).ProblemID

@@ -114,7 +114,7 @@ Public Class NotesAndLetterStepTests
                         view.SetRowCellValue(0, view.Columns("Expense GL Account"), 8)
                         view.SetRowCellValue(0, view.Columns("Amount"), 120D)
                         view.SetRowCellValue(0, view.Columns("Cost Center"), 1)
-                        f.GetType().GetMethod("bbiNewNote_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
+                        Click(f, "bbiNewNote")
                         Member(f, "btnSave").PerformClick()
                         WaitFor(Function() CType(Member(f, "curInvoice"), APClasses.Invoice).InvoiceID > 0)
                         Using g As New AP___Invoice_Entry.frmInvoiceEntry(0, 1, CType(Member(f, "curInvoice"), APClasses.Invoice).InvoiceID, SharedObjects.Globals.gUsr, False, Nothing)

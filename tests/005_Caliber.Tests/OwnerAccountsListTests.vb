@@ -68,7 +68,7 @@ Public Class OwnerAccountsListTests
                                                     Next
                                                 End Sub
                         f.SelectUnit(False, False)
-                        f.GetType().GetMethod("bbiView_ItemClick", Any).Invoke(f, {Nothing, Nothing})
+                        Click(f, "bbiView")
                     End Using
                 End Sub)
         Assert.Equal("Web Login is NOT authorized", status)

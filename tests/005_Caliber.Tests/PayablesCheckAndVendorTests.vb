@@ -174,7 +174,7 @@ Public Class PayablesCheckAndVendorTests
                         Dim c = combo(f)
                         Assert.Equal({"None", "1000 - Operating Cash", "1010 - Reserve Cash", "1020 - Money Market"}, c.Items.Cast(Of SharedObjects.ComboObj)().Select(Function(o) o.ToString()).ToArray())
                         c.SelectedIndex = 2
-                        GetType(Caliber.frmAPPaymentAccounts).GetMethod("btnSave_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
+                        Click(f, "btnSave")
                     End Using
                     Using f As New Caliber.frmAPPaymentAccounts()
                         f.Show()

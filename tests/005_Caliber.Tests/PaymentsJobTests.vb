@@ -193,7 +193,7 @@ Public Class PaymentsJobTests
         Dim closed As New Common_Objects.Deposit(Assert.Single(deposits(1)))
         Sta.Run(Sub()
                     Using f As New Caliber.frmDepositItems(closed)
-                        GetType(Caliber.frmDepositItems).GetMethod("bbiReopen_ItemClick", Any).Invoke(f, {Nothing, Nothing})
+                        Click(f, "bbiReopen")
                     End Using
                 End Sub)
         Dim reopened As New Common_Objects.Deposit(Assert.Single(deposits(0)))

@@ -97,7 +97,7 @@ Public Class PositivePayAndNumberingTests
                         Using answer As Timer = Answerer(), f As New Caliber.frmManagementCompanySettings()
                             f.Show()
                             CType(Member(f, choice), RadioButton).Checked = True
-                            f.GetType().GetMethod("btnSave_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
+                            Click(f, "btnSave")
                         End Using
                         Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
                         Using f As New Caliber.frmManagementCompanySettings()

@@ -49,10 +49,10 @@ Public Class SendLetterTests
                     Using closer As New Timer With {.Interval = 200, .Enabled = True}, f As New frmOwnerAccounts()
                         AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Modal AndAlso Not TypeOf d Is Common_Objects.frmStatus).ToList().ForEach(Sub(d) d.Close())
                         f.GetType().GetMethod("LoadUnitAccounts", Any).Invoke(f, {})
-                        f.GetType().GetMethod("bbiSendLetter_ItemClick", Any).Invoke(f, {Nothing, Nothing})
+                        Click(f, "bbiSendLetter")
                         Using letter = Application.OpenForms.OfType(Of frmSendLetter2)().Single()
                             letter.GetType().GetProperty("cboTemplates", Any).GetValue(letter).Text = "Welcome Letter"
-                            letter.GetType().GetMethod("btnSend_Click", Any).Invoke(letter, {Nothing, EventArgs.Empty})
+                            Click(letter, "btnSend")
                             doc = CType(letter.GetType().GetProperty("cppe", Any).GetValue(letter).Documents, IEnumerable).Cast(Of Object)().Single()
                         End Using
                     End Using

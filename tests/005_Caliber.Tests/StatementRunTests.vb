@@ -53,7 +53,7 @@ Public Class StatementRunTests
                         client.Checked = True
                         For Each g As DevExpress.XtraTreeList.Nodes.TreeListNode In client.Nodes : g.Checked = True : Next
                         Member(f, "_chkIgnoreHold").Checked = True
-                        f.GetType().GetMethod("btnRun_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
+                        Click(f, "btnRun")
                         Dim clock = Stopwatch.StartNew()
                         Do Until f.Enabled OrElse clock.Elapsed.TotalSeconds > 60 : Application.DoEvents() : Loop
                     End Using
@@ -88,7 +88,7 @@ Public Class StatementRunTests
                         Dim client = tree.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().First(Function(n) CStr(n.GetValue(0)) = "Willow Creek HOA")
                         client.Checked = True
                         For Each r As DevExpress.XtraTreeList.Nodes.TreeListNode In client.Nodes : r.Checked = True : Next
-                        f.GetType().GetMethod("btnRun_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
+                        Click(f, "btnRun")
                         Dim clock = Stopwatch.StartNew()
                         Do Until f.DialogResult = DialogResult.OK OrElse clock.Elapsed.TotalSeconds > 60 : Application.DoEvents() : Loop
                     End Using

@@ -52,7 +52,7 @@ Public Class WorkQueueListsTests
                         f.Show()
                         Dim groupBy As Object = Member(f, "cboGroupBy")
                         groupBy.SelectedItem = "Client"
-                        f.GetType().GetMethod("btnNext_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {Nothing, EventArgs.Empty})
+                        Click(f, "btnNext")
                         Dim html = ShownReport()
                         Assert.Matches("Willow Creek HOA[\s\S]*WO-1001[\s\S]*Lawn not mowed[\s\S]*Greenway Landscaping[\s\S]*Vendor confirmed the mowing schedule", html)
                         Assert.Matches("WO-1002[\s\S]*Leaking pipe[\s\S]*Bright Spark Electric", html)
@@ -72,7 +72,7 @@ Public Class WorkQueueListsTests
                         f.Show()
                         Dim homes As Object = Member(f, "chkUnit")
                         homes.Checked = True
-                        f.GetType().GetMethod("btnNext_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {Nothing, EventArgs.Empty})
+                        Click(f, "btnNext")
                         Dim html = ShownReport()
                         Assert.Matches("Association[\s\S]*Willow Creek HOA[\s\S]*Annual meeting set for March[\s\S]*Maria Lopez", html)
                         Assert.Matches("Home[\s\S]*12 Willow Ln[\s\S]*Owner asked about the fence rules[\s\S]*Daniel Kim", html)
