@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports Xunit
 
-' Corporate accounting (issue 32, point 13): Harbor View Rentals' corporate transaction account (frmMCBTransactionAccount,
+' Corporate accounting: Harbor View Rentals' corporate transaction account (frmMCBTransactionAccount,
 ' the corporate client's Management Fees account), as the dashboard opens it.
 Public Class CorporateAccountEntryTests
     Implements IClassFixture(Of LocalDatabase)
@@ -60,7 +60,7 @@ Public Class CorporateAccountEntryTests
                     closer.Start()
                     Using f As New Caliber.frmMCBTransactionAccount(3)
                         f.LoadForm(2, tacct, True)
-                        f.GetType().GetMethod("AddNewEntryToolStripMenuItem_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f, EventArgs.Empty})
+                        Click(f, "AddNewEntryToolStripMenuItem")
                     End Using
                     closer.Stop()
                 End Sub)

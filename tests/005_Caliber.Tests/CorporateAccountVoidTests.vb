@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Corporate accounting (issue 32, point 13): Harbor View Rentals' corporate transaction account (frmMCBTransactionAccount, the
+' Corporate accounting: Harbor View Rentals' corporate transaction account (frmMCBTransactionAccount, the
 ' Management Fees account) loaded as the form loads it, its grid's Void Transaction and the Show Reversals button.
 Public Class CorporateAccountVoidTests
     Implements IClassFixture(Of LocalDatabase)
@@ -89,7 +89,7 @@ Public Class CorporateAccountVoidTests
         Dim invoiceID As Integer, listed As New List(Of Decimal)
         WithAccountForm(Sub(f)
                             ' Add New Entry, posted to the client AP: the charge and its invoice to the corporate payee.
-                            f.GetType().GetMethod("AddNewEntryToolStripMenuItem_Click", Flags).Invoke(f, {f, EventArgs.Empty})
+                            Click(f, "AddNewEntryToolStripMenuItem")
                             f.GetType().GetMethod("LoadTransactionAccount_THREADED", Flags).Invoke(f, Nothing)
                             invoiceID = Shown(f).Max(Function(t) t.RefundInvoiceID)
                             ClickOnRow(f, Shown(f).FindIndex(Function(t) t.RefundInvoiceID = invoiceID), "VoidEntryToolStripMenuItem_Click")

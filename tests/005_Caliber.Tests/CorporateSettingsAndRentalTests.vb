@@ -2,8 +2,8 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Issue 46's sweep (B6: module, date and custom field kinds): each job through the program's own
-' forms on the sample book, failing while the added name had a value of its own.
+' A corporate client's accounting settings, the sign-in sheet's long date and a rental client's note, toolbox
+' menu and AR aging: each job through the program's own forms on the sample book.
 Public Class CorporateSettingsAndRentalTests
     Implements IClassFixture(Of LocalDatabase)
 
@@ -25,34 +25,13 @@ Public Class CorporateSettingsAndRentalTests
         Caliber.Globals.gDepositSettings = New Common_Objects.DepositSettings()
     End Sub
 
-    Private Shared Function Member(o As Object, name As String) As Object
-        Dim t As Type = o.GetType()
-        Do Until t Is Nothing
-            Dim f = t.GetField(name, Any Or BindingFlags.DeclaredOnly)
-            If f IsNot Nothing Then Return f.GetValue(o)
-            Dim p = t.GetProperty(name, Any Or BindingFlags.DeclaredOnly)
-            If p IsNot Nothing Then Return p.GetValue(o)
-            t = t.BaseType
-        Loop
-        Return Nothing
-    End Function
-
-    Private Function Scalar(sql As String) As Integer
-        Dim v As Integer = 0, er As String = ""
-        Assert.True(mDB.Data.SelectScalarInteger(sql, v, er), er)
-        Return v
-    End Function
-
-    ' A timer on the UI thread that hands each modal dialog to reply.
-    Private Shared Function Answer(reply As Action(Of Form)) As Timer
-        Dim t As New Timer With {.Interval = 200, .Enabled = True}
-        AddHandler t.Tick, Sub() Array.ForEach(Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Visible AndAlso d.Modal).ToArray(), reply)
-        Return t
+    Private Function Scalar(sql As String, ParamArray values As Object()) As Integer
+        Return CInt(mDB.Read(sql, values).Rows(0)(0))
     End Function
 
     ' Company dashboard > Settings (the corporate accounting client, Lakeside Corporate), saved: the
-    ' client stays the corporate accounting client the program loads (IntegrateAccounting, which the
-    ' form stores, was its own 22; LoadCorporateClient and the others look for CorporateAcct).
+    ' client stays the corporate accounting client the program loads (the form stores the kind that
+    ' LoadCorporateClient and the others look for).
     <Fact>
     Public Sub CorporateAccountingSettings_Saved_StayTheCorporateClient()
         Dim id As Integer = Scalar("SELECT ClientID FROM Clients WHERE ClientCode = 'LPM'")
@@ -60,7 +39,7 @@ Public Class CorporateSettingsAndRentalTests
         Sta.Run(Sub()
                     Using f As New Caliber.frmChangeCorpClientAccountingInfo(False), t = Answer(Sub(d) d.Close())
                         f.Show()
-                        f.GetType().GetMethod("btnSave_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
+                        Click(f, "btnSave")
                         Assert.Equal(DialogResult.OK, f.DialogResult)
                     End Using
                 End Sub)
@@ -68,8 +47,7 @@ Public Class CorporateSettingsAndRentalTests
     End Sub
 
     ' Generate Sign-in Sheet (Willow Creek HOA) with the date shown in its Long form: the sheet's
-    ' heading carries the long date (DateSelected, which the sheet tests for the long form, was its
-    ' own 2 while the options store Long).
+    ' heading carries the long date, the form the options store.
     <Fact>
     Public Sub SignInSheet_LongDate_IsPrintedInItsLongForm()
         Dim html As String = "", er As String = ""
@@ -81,7 +59,7 @@ Public Class CorporateSettingsAndRentalTests
                         CType(Member(f, "chkDate"), ControlsLib.TGCheckBox).Checked = True
                         CType(Member(f, "rDateLong"), RadioButton).Checked = True
                         CType(Member(f, "dpDate"), ControlsLib.BMDatePicker).Value = #3/2/2026#
-                        f.GetType().GetMethod("btnNext_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
+                        Click(f, "btnNext")
                         Dim sw = Stopwatch.StartNew()
                         Do Until CBool(Member(f, "mReportResult")) OrElse CStr(Member(f, "mReportErMsg")) <> "" OrElse sw.Elapsed.TotalSeconds > 60
                             Threading.Thread.Sleep(100)
@@ -97,15 +75,14 @@ Public Class CorporateSettingsAndRentalTests
 
     ' Harbor View Rentals (a rental client): a new note on its architectural request offers "Owner OK"
     ' as its violation notes do, and the account dashboard's toolbox menu names its accounts "Tenant
-    ' Accounts" as the main window's Account menu does (IsRentalClient tested APartments, its own 10,
-    ' and the toolbox menu Residential, its own 13; the rental clients store Rental).
+    ' Accounts" as the main window's Account menu does (both test the rental module the rental clients store).
     <Fact>
     Public Sub RentalClient_NoteAndToolboxMenu_TakeTheRentalBranch()
         Dim er As String = "", ds As New DataSet
         Assert.True(mDB.Data.SelectFill("SELECT UnitID, GroupID FROM UnitAccounts WHERE UnitAccountID = 5 AND ClientID = 2", "U", ds, er), er)
         Dim unitID = CInt(ds.Tables("U").Rows(0)(0)), groupID = CInt(ds.Tables("U").Rows(0)(1))
         Dim arcID = Scalar("INSERT INTO ArchitecturalItems (ClientID, GroupID, UnitID, TAcctID, ProcessStartDate, Status, RequestTypeID, PrimaryStatus, CreatedByType, CreatedBy, ModifiedBy) " &
-                           "SELECT 2, " & groupID & ", " & unitID & ", 0, '2026-02-04', 0, ID, -1, 1, 1, 1 FROM ArchitecturalTypes WHERE ArchitecturalType = 'Fence' RETURNING ArchitecturalID")
+                           "SELECT 2, ?, ?, 0, '2026-02-04', 0, ID, -1, 1, 1, 1 FROM ArchitecturalTypes WHERE ArchitecturalType = 'Fence' RETURNING ArchitecturalID", groupID, unitID)
         Dim prm = New OleDb.OleDbParameter() {AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, arcID, "@ArchitecturalID")}
         Assert.True(mDB.Data.ExecuteSPFill("[LoadArchitecturalItem]", prm, "AI", ds, er), er)
         Dim item As New Caliber.ArchitecturalItem(ds.Tables("AI").Rows.Cast(Of DataRow).Single())
@@ -120,7 +97,7 @@ Public Class CorporateSettingsAndRentalTests
                                          d.Close()
                                      End Sub)
                         f.Show()
-                        f.GetType().GetMethod("NewNote", Any).Invoke(f, Nothing)
+                        Click(f, "tsbNewNoteDX")
                     End Using
                     fm.GetType().GetMethod("uAdmin_RaiseToolboxPanel", Any).Invoke(fm, {AlmeVo.Enums.Dashboards.MainAccount, Drawing.Point.Empty})
                     toolboxes = fm.ToolboxMenu.clstToolboxes.Items.Cast(Of Object)().Select(Function(i) i.ToString()).ToArray()
@@ -131,8 +108,7 @@ Public Class CorporateSettingsAndRentalTests
     End Sub
 
     ' Harbor View Rentals > Reporting > Accounts Receivable Aging Report: the owner accounts are listed
-    ' under their rental group (ARModule, which the toolbox passes as the report's rental flag, was
-    ' its own 14; the rental clients store Rental).
+    ' under their rental group (the toolbox passes the rental module as the report's rental flag).
     <Fact>
     Public Sub RentalClient_ARAgingFromTheReportsToolbox_ListsUnderTheRentalGroup()
         Dim html As String = ""
@@ -141,7 +117,7 @@ Public Class CorporateSettingsAndRentalTests
                     Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(Caliber.Globals.gCore.Clients.Cast(Of Common_Objects.Client)().First(Function(c) c.ClientID = 2))
                     Using host As New Form(), f As New Caliber.frmReports(0, AlmeVo.Enums.ReportsToolboxTypes.ClientLevel),
                           t = Answer(Sub(d)
-                                         If TypeOf d Is Common_Objects.frmReportOptionsCC Then d.GetType().GetMethod("btnOK_Click", Any).Invoke(d, {Nothing, EventArgs.Empty}) Else d.Close()
+                                         If TypeOf d Is Common_Objects.frmReportOptionsCC Then Click(d, "btnOK") Else d.Close()
                                      End Sub)
                         host.Controls.Add(f)
                         host.Show()

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Jobs that rest on the grid, tree and editor behaviours of the suite's stand-in (issue 33), through
+' Jobs that rest on the grid, tree and editor behaviours of the suite's stand-in, through
 ' the program's own forms on the local database, behind the edition check.
 Public Class GridTreeEditorJobTests
     Implements IClassFixture(Of LocalDatabase)
@@ -18,17 +18,6 @@ Public Class GridTreeEditorJobTests
         Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
         Caliber.Globals.gDepositSettings = New Common_Objects.DepositSettings()
     End Sub
-
-    Private Shared Function Member(o As Object, name As String) As Object
-        Dim t As Type = o.GetType()
-        Do
-            Dim f As FieldInfo = t.GetField(name, Any)
-            If f IsNot Nothing Then Return f.GetValue(o)
-            Dim p As PropertyInfo = t.GetProperty(name, Any)
-            If p IsNot Nothing Then Return p.GetValue(o)
-            t = t.BaseType
-        Loop
-    End Function
 
     Private Function Rows(sql As String) As DataTable
         Dim ds As New DataSet, er As String = ""
@@ -112,7 +101,7 @@ Public Class GridTreeEditorJobTests
                         Type(grid, 1, 4, "1")
                         Assert.Equal("$0.00", CType(Member(f, "lblBalance"), Label).Text)
                         Dim closer = CloseDialogsAsTheyCome()
-                        GetType(Caliber.frmJournalEntryDX).GetMethod("btnSave_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
+                        Click(f, "btnSave")
                         closer.Stop()
                     End Using
                 End Sub)
@@ -156,7 +145,7 @@ Public Class GridTreeEditorJobTests
                     Using f As New SharedObjects.frmSelectDate(True, #1/1/1900#, 0)
                         f.Show()
                         CType(Member(f, "mcMain"), MonthCalendar).SetDate(#3/10/2026#)
-                        GetType(SharedObjects.frmSelectDate).GetMethod("btnSave_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
+                        Click(f, "btnSave")
                         Assert.Equal(DialogResult.OK, f.DialogResult)
                         Assert.Equal(#3/10/2026#, f.SelectedDate)
                     End Using

@@ -32,10 +32,6 @@ Public Class PaymentsJobTests
         Return o
     End Function
 
-    Private Shared Sub Invoke(target As Object, name As String)
-        target.GetType().GetMethod(name, Any).Invoke(target, If(target.GetType().GetMethod(name, Any).GetParameters().Length = 0, Nothing, New Object() {Nothing, EventArgs.Empty}))
-    End Sub
-
     ' Deposits: a new register opened from the register picker (New) is listed, open, by the
     ' picker of the same client and bank account, with the bank account's name.
     <Fact>
@@ -197,7 +193,7 @@ Public Class PaymentsJobTests
         Dim closed As New Common_Objects.Deposit(Assert.Single(deposits(1)))
         Sta.Run(Sub()
                     Using f As New Caliber.frmDepositItems(closed)
-                        GetType(Caliber.frmDepositItems).GetMethod("bbiReopen_ItemClick", Any).Invoke(f, {Nothing, Nothing})
+                        Click(f, "bbiReopen")
                     End Using
                 End Sub)
         Dim reopened As New Common_Objects.Deposit(Assert.Single(deposits(0)))

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Statements (issue 32, point 16): Create Statements (frmRunStatements) run as a user runs it, on
+' Statements: Create Statements (frmRunStatements) run as a user runs it, on
 ' the sample book: First Community Bank, Willow Creek HOA ticked, statement holds ignored (its two
 ' owing homes draft by ACH), every transaction account, the proposed dates; the dialogs it opens
 ' are answered as a user does.
@@ -21,10 +21,6 @@ Public Class StatementRunTests
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
         Caliber.Globals.gCore.LoadStubs()
     End Sub
-
-    Private Shared Function Member(o As Object, name As String) As Object
-        Return o.GetType().GetField(name, Any)?.GetValue(o)
-    End Function
 
     ' The transaction accounts: all; the dates: as proposed; the output folder: the one given; a message: OK or Yes.
     Private Shared Sub Answer(Optional folder As String = "")
@@ -57,7 +53,7 @@ Public Class StatementRunTests
                         client.Checked = True
                         For Each g As DevExpress.XtraTreeList.Nodes.TreeListNode In client.Nodes : g.Checked = True : Next
                         Member(f, "_chkIgnoreHold").Checked = True
-                        f.GetType().GetMethod("btnRun_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
+                        Click(f, "btnRun")
                         Dim clock = Stopwatch.StartNew()
                         Do Until f.Enabled OrElse clock.Elapsed.TotalSeconds > 60 : Application.DoEvents() : Loop
                     End Using
@@ -72,7 +68,7 @@ Public Class StatementRunTests
         Assert.DoesNotContain("WCH-0001", shown)
     End Sub
 
-    ' Coupons (issue 32, point 17): Create Coupons (frmRunCoupons) for Willow Creek HOA's quarterly
+    ' Coupons: Create Coupons (frmRunCoupons) for Willow Creek HOA's quarterly
     ' assessment from 1/1/2026, ACH homes included, into a chosen folder: the association's coupon
     ' type (Optimal) writes its coupon list, a line for each home.
     <Fact>
@@ -92,7 +88,7 @@ Public Class StatementRunTests
                         Dim client = tree.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().First(Function(n) CStr(n.GetValue(0)) = "Willow Creek HOA")
                         client.Checked = True
                         For Each r As DevExpress.XtraTreeList.Nodes.TreeListNode In client.Nodes : r.Checked = True : Next
-                        f.GetType().GetMethod("btnRun_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
+                        Click(f, "btnRun")
                         Dim clock = Stopwatch.StartNew()
                         Do Until f.DialogResult = DialogResult.OK OrElse clock.Elapsed.TotalSeconds > 60 : Application.DoEvents() : Loop
                     End Using

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Issue 31's work queues and reports whose forms hand the procedure T-SQL text to run, through the
+' Work queues and reports whose forms hand the procedure T-SQL text to run, through the
 ' program's own forms on the sample book, from the point behind the edition check.
 Public Class WorkQueueListsTests
     Implements IClassFixture(Of LocalDatabase)
@@ -29,10 +29,6 @@ Public Class WorkQueueListsTests
         Return html
     End Function
 
-    Private Shared Function Member(f As Object, name As String) As Object
-        Return f.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(f)
-    End Function
-
     ' Memorized Maintenance Items (frmRecurringWorkOrders): opened with every association and
     ' category checked, it lists the sample book's two recurring work orders.
     <Fact>
@@ -56,7 +52,7 @@ Public Class WorkQueueListsTests
                         f.Show()
                         Dim groupBy As Object = Member(f, "cboGroupBy")
                         groupBy.SelectedItem = "Client"
-                        f.GetType().GetMethod("btnNext_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {Nothing, EventArgs.Empty})
+                        Click(f, "btnNext")
                         Dim html = ShownReport()
                         Assert.Matches("Willow Creek HOA[\s\S]*WO-1001[\s\S]*Lawn not mowed[\s\S]*Greenway Landscaping[\s\S]*Vendor confirmed the mowing schedule", html)
                         Assert.Matches("WO-1002[\s\S]*Leaking pipe[\s\S]*Bright Spark Electric", html)
@@ -76,7 +72,7 @@ Public Class WorkQueueListsTests
                         f.Show()
                         Dim homes As Object = Member(f, "chkUnit")
                         homes.Checked = True
-                        f.GetType().GetMethod("btnNext_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {Nothing, EventArgs.Empty})
+                        Click(f, "btnNext")
                         Dim html = ShownReport()
                         Assert.Matches("Association[\s\S]*Willow Creek HOA[\s\S]*Annual meeting set for March[\s\S]*Maria Lopez", html)
                         Assert.Matches("Home[\s\S]*12 Willow Ln[\s\S]*Owner asked about the fence rules[\s\S]*Daniel Kim", html)
