@@ -14,7 +14,7 @@ eval "$(bash db/setup.sh sample)"
 # The stand-in services (005_Caliber/services.sh: SendGrid ...) start here and stop with the program.
 appdata="${XDG_CONFIG_HOME:-$HOME/.config}/Caliber"
 eval "$(bash 005_Caliber/services.sh start)"
-trap 'bash 005_Caliber/services.sh stop' EXIT
+trap "bash '$PWD/005_Caliber/services.sh' stop" EXIT
 # Every outside service the program calls is on this machine (the README's settings table).
 export CALIBER_HOADTS_URL="${CALIBER_HOADTS_URL:-http://localhost/hoadts/HOADTS.asmx}" \
   CALIBER_ALLIANCE_API_URL="${CALIBER_ALLIANCE_API_URL:-http://localhost/alliance/}"

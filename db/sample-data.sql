@@ -308,6 +308,13 @@ INSERT INTO Contacts (FirstName, LastName, FirstName1, LastName1, DisplayName, S
   ('Priya', 'Shah', 'Priya', 'Shah', 'Priya Shah', false, 'priya.shah@example.com'),
   ('Owen', 'Reed', 'Owen', 'Reed', 'Owen Reed', false, 'owen.reed@example.com');
 UPDATE Contacts SET Address1 = '40 Elm St', City = 'Eugene', State = 'OR', ZipCode = '97401', Country = 'USA' WHERE ContactID IN (4, 5);
+-- What the search toolbox also finds homeowners by: an owner's company (entity), preferred languages (3 French), phones
+-- (RefType 24: a contact's) and homes' parking spaces.
+UPDATE Contacts SET Entity = 'Silva Holdings LLC' WHERE ContactID = 2;
+UPDATE Contacts SET PreferredLanguageId = 3 WHERE ContactID IN (3, 5);
+INSERT INTO Phones (RefType, RefID, PhoneType, AreaCode, Number, IsPrimary, IsSecondary, NameOption) VALUES
+  (24, 1, 1, '541', '555-0701', true, false, 0), (24, 4, 2, '541', '555-0704', true, false, 0);
+UPDATE Units SET ParkingSpaces = CASE UnitID WHEN 1 THEN 'P-11' ELSE 'P-12' END WHERE UnitID IN (1, 2);
 INSERT INTO LinkContactToUnitAccount (ContactID, UnitAccountID, IsPrimary, IsOwner) VALUES
   (1, 1, true, true), (2, 2, true, true), (3, 3, true, true), (4, 4, true, true), (5, 5, true, true);
 
@@ -337,6 +344,7 @@ ORDER BY a.ARTransactionID, s.Debit DESC;
 INSERT INTO Vendors (CompanyName, VendorCode, Address1, City, State, Zip, Country, Phone, Email, PrimaryContactName, Requires1099) VALUES
   ('Greenway Landscaping', 'GREEN', '77 Meadow Rd', 'Springfield', 'OR', '97477', 'USA', '555-0400', 'office@greenway.example.com', 'Lena Ortiz', true),
   ('Bright Spark Electric', 'SPARK', '9 Volt Ave', 'Springfield', 'OR', '97477', 'USA', '555-0500', 'service@brightspark.example.com', 'Sam Patel', true);
+UPDATE Vendors SET EIN = CASE VendorCode WHEN 'GREEN' THEN '93-1234567' ELSE '93-7654321' END;
 INSERT INTO VendorAssignments (VendorID, RefID, RefType, DoNotAllow) VALUES (1, 1, 1, false), (2, 2, 1, false);
 INSERT INTO Invoices (ClientID, PayeeType, PayeeID, InvoiceNumber, InvoiceDate, DueDate, Amount, APGLAccountID, Received, ReceivedDate, CreatedBy) VALUES
   (1, 14, 1, 'GL-1001', '2026-01-05', '2026-02-04', 450, 4, true, '2026-01-06', 1),

@@ -106,7 +106,7 @@ Public Class frmSearchResults
                 ' Exiting here has the same effect as reaching End Select.
                 Exit Sub
 
-            Case SearchTypes.Divisions, SearchTypes.Clients, SearchTypes.Group, SearchTypes.CaptiveInsurer, SearchTypes.SubClients, SearchTypes.CorporateCaptive, SearchTypes.ContactFirstName
+            Case SearchTypes.Divisions, SearchTypes.Clients, SearchTypes.Group, SearchTypes.CaptiveInsurer, SearchTypes.SubClients, SearchTypes.CorporateCaptive, SearchTypes.ContactFirstName, SearchTypes.Entity, SearchTypes.PreferredLanguage
                 col0.HeaderText = "Division"
                 col1.HeaderText = "Client"
                 col2.HeaderText = "Group"
@@ -979,7 +979,7 @@ Public Class frmSearchResults
                     xNullFunctions.sNull(dr("AccountNumber")), _
                     xNullFunctions.sNull(dr("CFValue")))
 
-                Case SearchTypes.Divisions, SearchTypes.Clients, SearchTypes.Group, SearchTypes.CaptiveInsurer, SearchTypes.SubClients, SearchTypes.CorporateCaptive, SearchTypes.ContactFirstName
+                Case SearchTypes.Divisions, SearchTypes.Clients, SearchTypes.Group, SearchTypes.CaptiveInsurer, SearchTypes.SubClients, SearchTypes.CorporateCaptive, SearchTypes.ContactFirstName, SearchTypes.Entity, SearchTypes.PreferredLanguage
                     newRow.CreateCells(dgMain, _
                     xNullFunctions.sNull(dr("DivisionName")), _
                     xNullFunctions.sNull(dr("ClientName")), _
@@ -1284,7 +1284,7 @@ Public Class frmSearchResults
                     OpenAccountDashboard(dr)
                 End If
 
-            Case SearchTypes.Divisions, SearchTypes.Clients, SearchTypes.Group, SearchTypes.CaptiveInsurer, SearchTypes.SubClients, SearchTypes.CorporateCaptive, SearchTypes.ContactFirstName, _
+            Case SearchTypes.Divisions, SearchTypes.Clients, SearchTypes.Group, SearchTypes.CaptiveInsurer, SearchTypes.SubClients, SearchTypes.CorporateCaptive, SearchTypes.ContactFirstName, SearchTypes.Entity, SearchTypes.PreferredLanguage, _
                 SearchTypes.UnitAddress, SearchTypes.LotNumber, SearchTypes.Block, SearchTypes.UnitNumber, SearchTypes.AccountNumber, _
                 SearchTypes.MailingAddress, SearchTypes.CodeNumber, SearchTypes.PriorAccountNumber, SearchTypes.SerialNumber, SearchTypes.PlateNumber, SearchTypes.PendingActivations, _
                 SearchTypes.ParkingSpaces, SearchTypes.AdditionalAcctNumber, SearchTypes.ClientEmail, SearchTypes.ClientContacts

@@ -101,7 +101,7 @@ Public Class ucDXPhone
         Dim p As Phone = Nothing
         Dim frm As New frmPhone(p, ListOfNames, False)
         If frm.ShowDialog() = DialogResult.OK Then
-            frm.NewPhone.RefType = ObjectTypes.Phones
+            frm.NewPhone.RefType = _RefType
             _Phones.Add(frm.NewPhone)
             SetDataSource()
             TriggerSomethingChanged()

@@ -4547,6 +4547,7 @@ Public Class Enums
         PhoneNumber
         VendorTaxIDNumber
         Block
+        PreferredLanguage
         ' Names the search results form (005 frmSearchResults) uses: those of a search the toolbox offers are that search's
         ' position in its list (a custom field search is -1).
         AdditionalAcctNumber = AccountNumber2

@@ -1565,18 +1565,18 @@ $$;
 -- frmMatchOwner: "EXEC LoadAdvSearchData_Contacts <ClientID>, 1, <UserID>" -> the association's (ClientID 0, as Advanced
 -- Search's global mode and a lockbox record of no known association send it: every association's) contacts with their
 -- accounts and homes, for the search grid: Advanced Search's Account tab shows, filters by (AdvSearchSettings) and opens
--- (GroupID, UnitID) the columns named there.
+-- (GroupID, UnitID) the columns named there; LotNumber is text, as the grids' LIKE filters compare it.
 DROP FUNCTION IF EXISTS LoadAdvSearchData_Contacts(integer, integer, integer);
 CREATE OR REPLACE FUNCTION LoadAdvSearchData_Contacts(p_ClientID integer, p_Mode integer, p_UserID integer) RETURNS TABLE (
   ContactID integer, DisplayName varchar, UnitAccountID integer, AccountNumber varchar, UnitID integer, UnitNumber varchar,
   Address1 varchar, City varchar, State varchar, ZipCode varchar, IsPrimary boolean, IsCurrent boolean, ClientID integer,
   ClientName varchar, ClientCode varchar, GroupID integer, FirstName1 varchar, LastName1 varchar, FirstName2 varchar, LastName2 varchar,
-  UnitAddress1 varchar, LotNumber integer, MailingAddress1 varchar, IsOwner boolean, IsOccupant boolean, IsRenter boolean)
+  UnitAddress1 varchar, LotNumber varchar, MailingAddress1 varchar, IsOwner boolean, IsOccupant boolean, IsRenter boolean)
 LANGUAGE sql STABLE AS $$
   SELECT ct.ContactID, ct.DisplayName::varchar, ua.UnitAccountID, ua.AccountNumber::varchar, u.UnitID, u.UnitNumber::varchar,
          u.Address1::varchar, u.City::varchar, u.State::varchar, u.ZipCode::varchar, l.IsPrimary, ua.IsCurrent, ua.ClientID,
          cl.ClientName::varchar, cl.ClientCode::varchar, COALESCE(u.GroupID, ua.GroupID), COALESCE(ct.FirstName1, ct.FirstName)::varchar,
-         COALESCE(ct.LastName1, ct.LastName)::varchar, ct.FirstName2::varchar, ct.LastName2::varchar, u.Address1::varchar, u.LotNumber,
+         COALESCE(ct.LastName1, ct.LastName)::varchar, ct.FirstName2::varchar, ct.LastName2::varchar, u.Address1::varchar, u.LotNumber::varchar,
          ct.Address1::varchar, l.IsOwner, l.IsOccupant, l.IsRenter
   FROM LinkContactToUnitAccount l JOIN Contacts ct ON ct.ContactID = l.ContactID JOIN UnitAccounts ua ON ua.UnitAccountID = l.UnitAccountID
   LEFT JOIN Units u ON u.UnitID = ua.UnitID LEFT JOIN Clients cl ON cl.ClientID = ua.ClientID

@@ -261,7 +261,8 @@ CREATE VIEW shell_SearchRows AS
     u.Address1 AS Address, u.Address2, u.City, u.State, u.ZipCode, u.Country, u.LotNumber, u.UnitNumber, u.Block,
     c.Address1 AS MailingAddress1, c.City AS MailingCity, c.State AS MailingState, c.ZipCode AS MailingZipCode, c.Email,
     a.AccountNumber, a.PriorAccountNumber, a.AccountNumber2, a.SecurityCode, a.IsCurrent,
-    COALESCE(l.IsOwner, false) AS IsOwner, COALESCE(l.IsOccupant, false) AS IsOccupant
+    COALESCE(l.IsOwner, false) AS IsOwner, COALESCE(l.IsOccupant, false) AS IsOccupant,
+    c.Country AS MailingCountry, COALESCE(c.SameAsUnit, false) AS SameAsUnit, c.Entity, c.PreferredLanguageId, u.ParkingSpaces
   FROM UnitAccounts a JOIN Units u ON u.UnitID = a.UnitID AND NOT u.IsDeleted
     JOIN Clients cl ON cl.ClientID = a.ClientID AND NOT cl.IsDeleted
     LEFT JOIN Groups g ON g.GroupID = COALESCE(u.GroupID, a.GroupID)
@@ -270,28 +271,76 @@ CREATE VIEW shell_SearchRows AS
     LEFT JOIN Contacts c ON c.ContactID = l.ContactID AND NOT c.IsDeleted
   WHERE NOT a.IsDeleted;
 
--- frmSearch: "EXEC Search <type>, <everywhere>, <level>, <objectID>, '<text>', <userID>" -> the matching
--- homeowner accounts. The type is the position of the search field in frmSearch's list (owner names,
--- addresses, lot, unit, account numbers, division, client, group, codes, contact, e-mail, block); the
--- level and ID (0 division, 1 client, 2 group) narrow it unless everywhere is set.
+-- frmSearch: "EXEC Search <type>, <everywhere>, <level>, <objectID>, '<text>', <userID>" -> the rows whose searched value
+-- holds the text, with the columns frmSearchResults shows for that type (one cursor: the types' columns differ). The type is
+-- the position of the search field in frmSearch's list: invoices (12), AP checks (13), work orders (16) and vendors (17 name,
+-- 30 tax ID) come from their tables; every other type finds homeowner accounts by their owner's names, addresses, lot, unit,
+-- account numbers, division, client, group, codes, AR payment reference (14), violation (15), pass, badge or key (20), vehicle
+-- license (21), parking spaces (22), entity (23), e-mail (28, the contact's Emails), phone (29, its Phones), block or
+-- preferred language (32). A vendor's tax ID is searched where it stands as text (EIN, TaxID): the encrypted FedTaxID that
+-- Vendor.Save writes is the program's to read. The mailing address searches (3, 27), e-mail and phone show the contact's mailing address (the
+-- unit's where the contact has it the same). The level and ID (0 division, 1 client, 2 group) narrow it unless everywhere
+-- is set (vendors serve every client).
+DROP FUNCTION IF EXISTS Search(integer, boolean, integer, integer, varchar, integer);
 CREATE OR REPLACE FUNCTION Search(SearchType integer, Everywhere boolean, SearchLevel integer, ObjectID integer, SearchText varchar, UserID integer)
-RETURNS TABLE (DivisionID integer, DivisionName varchar, ClientID integer, ClientName varchar, ClientCode varchar, GroupID integer, GroupName varchar,
-  GroupCode varchar, UnitID integer, UnitAccountID integer, Owner text, DisplayName text, Address varchar, City varchar, State varchar, ZipCode varchar,
-  Country varchar, LotNumber integer, UnitNumber varchar, Block varchar, AccountNumber varchar, PriorAccountNumber varchar, AccountNumber2 varchar,
-  SecurityCode varchar, Email varchar, IsCurrent boolean, CFValue text)
-LANGUAGE sql STABLE AS $$
-  SELECT s.DivisionID, s.DivisionName, s.ClientID, s.ClientName, s.ClientCode, s.GroupID, s.GroupName, s.GroupCode, s.UnitID, s.UnitAccountID,
-    s.Owner, s.Owner, s.Address, s.City, s.State, s.ZipCode, s.Country, s.LotNumber, s.UnitNumber, s.Block, s.AccountNumber, s.PriorAccountNumber,
-    s.AccountNumber2, s.SecurityCode, s.Email, s.IsCurrent, NULL::text
-  FROM shell_SearchRows s
-  WHERE (CASE $1 WHEN 0 THEN s.LastName WHEN 1 THEN s.FirstName WHEN 2 THEN s.Address WHEN 3 THEN s.MailingAddress1
-          WHEN 4 THEN s.LotNumber::text WHEN 5 THEN s.UnitNumber WHEN 6 THEN s.AccountNumber WHEN 7 THEN s.DivisionName
-          WHEN 8 THEN s.ClientName WHEN 9 THEN s.GroupName WHEN 10 THEN s.ClientCode WHEN 11 THEN s.GroupCode
-          WHEN 18 THEN s.SecurityCode WHEN 19 THEN s.PriorAccountNumber WHEN 24 THEN s.AccountNumber2 WHEN 25 THEN s.LastName
-          WHEN 26 THEN s.FirstName WHEN 27 THEN s.MailingAddress1 WHEN 28 THEN s.Email WHEN 31 THEN s.Block END) ILIKE '%' || $5 || '%'
-    AND ($2 OR $4 = 0 OR ($3 = 0 AND s.DivisionID = $4) OR ($3 = 1 AND s.ClientID = $4) OR ($3 = 2 AND s.GroupID = $4))
-  ORDER BY s.ClientName, s.LastName, s.AccountNumber
-$$;
+RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+DECLARE
+  -- In each query $1[1] is the type, $1[2] the text; c is the client, whose division is its parent or its own.
+  division text := 'CASE WHEN c.ParentType = 0 AND c.ParentID > 0 THEN c.ParentID ELSE c.DivisionID END';
+  q text := CASE
+    WHEN SearchType = 12 THEN 'SELECT i.InvoiceID, ' || division || ' AS DivisionID, c.ClientID, c.ClientName, NULL::integer AS GroupID, i.InvoiceNumber,
+        ap_payeename(i.PayeeType, i.PayeeID) AS Payee, i.Amount, i.InvoiceDate
+      FROM Invoices i JOIN Clients c ON c.ClientID = i.ClientID WHERE NOT COALESCE(i.IsDeleted, false) AND i.InvoiceNumber ILIKE ''%'' || $1[2] || ''%''
+      ORDER BY c.ClientName, i.InvoiceNumber'
+    WHEN SearchType = 13 THEN 'SELECT p.PaymentID, ' || division || ' AS DivisionID, c.ClientID, c.ClientName, NULL::integer AS GroupID, p.CheckNumber,
+        p.PayeeName, p.Amount, p.PaymentDate
+      FROM Payments p JOIN Clients c ON c.ClientID = p.ClientID WHERE NOT p.IsDeleted AND p.CheckNumber ILIKE ''%'' || $1[2] || ''%''
+      ORDER BY c.ClientName, p.CheckNumber'
+    WHEN SearchType = 16 THEN 'SELECT m.ProblemID, ' || division || ' AS DivisionID, c.ClientID, c.ClientName, m.GroupID, m.WorkOrderNumber,
+        v.CompanyName AS Vendor, m.ProblemDate, COALESCE(NULLIF(m.JobLocation, ''''), u.Address1) AS Location,
+        CASE WHEN m.RefType = 3 THEN m.RefID ELSE 0 END AS UnitID
+      FROM MaintenanceProblems m JOIN Clients c ON c.ClientID = m.ClientID LEFT JOIN Vendors v ON v.VendorID = m.VendorID
+        LEFT JOIN Units u ON m.RefType = 3 AND u.UnitID = m.RefID
+      WHERE NOT m.IsDeleted AND m.WorkOrderNumber ILIKE ''%'' || $1[2] || ''%'' ORDER BY c.ClientName, m.WorkOrderNumber'
+    WHEN SearchType IN (17, 30) THEN 'SELECT v.VendorID, v.CompanyName, v.DBA, v.Location, v.PrimaryContactName,
+        COALESCE(NULLIF(v.EIN, ''''), v.TaxID) AS TaxID
+      FROM Vendors v WHERE NOT COALESCE(v.IsDeleted, false) AND (CASE WHEN $1[1]::integer = 17 THEN v.CompanyName || '' '' || COALESCE(v.DBA, '''')
+        ELSE COALESCE(NULLIF(v.EIN, ''''), v.TaxID) END) ILIKE ''%'' || $1[2] || ''%'' ORDER BY v.CompanyName'
+    ELSE 'SELECT s.DivisionID, s.DivisionName, s.ClientID, s.ClientName, s.ClientCode, s.GroupID, s.GroupName, s.GroupCode, s.UnitID, s.UnitAccountID,
+        s.Owner, s.Owner AS DisplayName, CASE WHEN k.Mailing THEN s.MailingAddress1 ELSE s.Address END AS Address,
+        CASE WHEN k.Mailing THEN s.MailingCity ELSE s.City END AS City, CASE WHEN k.Mailing THEN s.MailingState ELSE s.State END AS State,
+        CASE WHEN k.Mailing THEN s.MailingZipCode ELSE s.ZipCode END AS ZipCode, CASE WHEN k.Mailing THEN s.MailingCountry ELSE s.Country END AS Country,
+        s.LotNumber, s.UnitNumber, s.Block, s.AccountNumber, s.PriorAccountNumber, s.AccountNumber2, s.SecurityCode, e.Email, s.IsCurrent,
+        NULL::text AS CFValue, a.ARTransactionID, a.TAcctID, a.RefNumber AS ReferenceNumber, a.PostingDate AS PaymentDate, a.Amount,
+        v.ViolationNumber, v.ViolationDate, p.SerialNumber, vh.License AS Plate, s.ParkingSpaces, ph.PhoneNumber
+      FROM shell_SearchRows s
+        CROSS JOIN LATERAL (SELECT $1[1]::integer IN (3, 27, 28, 29) AND NOT s.SameAsUnit AS Mailing) k
+        LEFT JOIN ARTransactions a ON $1[1]::integer = 14 AND a.UnitAccountID = s.UnitAccountID AND NOT COALESCE(a.IsDeleted, false)
+        LEFT JOIN Violations v ON $1[1]::integer = 15 AND v.UnitAccountID = s.UnitAccountID AND NOT v.IsDeleted
+        LEFT JOIN PassesBadgesKeys p ON $1[1]::integer = 20 AND p.UnitAccountID = s.UnitAccountID AND NOT p.IsDeleted
+        LEFT JOIN Vehicles vh ON $1[1]::integer = 21 AND vh.UnitAccountID = s.UnitAccountID AND NOT vh.IsDeleted
+        LEFT JOIN Emails e ON $1[1]::integer = 28 AND e.RefType = 24 AND e.RefID = s.ContactID AND NOT e.IsDeleted
+        LEFT JOIN (SELECT x.RefID, CASE WHEN x.AreaCode <> '''' THEN ''('' || x.AreaCode || '') '' ELSE '''' END || COALESCE(x.Number, '''')
+            || CASE WHEN x.Extension <> '''' THEN '' x'' || x.Extension ELSE '''' END AS PhoneNumber FROM Phones x WHERE x.RefType = 24 AND NOT x.IsDeleted) ph
+          ON $1[1]::integer = 29 AND ph.RefID = s.ContactID
+        LEFT JOIN Languages lg ON $1[1]::integer = 32 AND lg.LanguageId = s.PreferredLanguageId
+      WHERE (CASE $1[1]::integer WHEN 0 THEN s.LastName WHEN 1 THEN s.FirstName WHEN 2 THEN s.Address WHEN 4 THEN s.LotNumber::text
+          WHEN 5 THEN s.UnitNumber WHEN 6 THEN s.AccountNumber WHEN 7 THEN s.DivisionName WHEN 8 THEN s.ClientName WHEN 9 THEN s.GroupName
+          WHEN 10 THEN s.ClientCode WHEN 11 THEN s.GroupCode WHEN 14 THEN a.RefNumber WHEN 15 THEN v.ViolationNumber WHEN 18 THEN s.SecurityCode
+          WHEN 19 THEN s.PriorAccountNumber WHEN 20 THEN p.SerialNumber WHEN 21 THEN vh.License WHEN 22 THEN s.ParkingSpaces WHEN 23 THEN s.Entity
+          WHEN 24 THEN s.AccountNumber2 WHEN 25 THEN s.LastName WHEN 26 THEN s.FirstName WHEN 28 THEN e.Email WHEN 29 THEN ph.PhoneNumber
+          WHEN 31 THEN s.Block WHEN 32 THEN lg.Name
+          WHEN 3 THEN CASE WHEN k.Mailing THEN s.MailingAddress1 ELSE s.Address END
+          WHEN 27 THEN CASE WHEN k.Mailing THEN s.MailingAddress1 ELSE s.Address END END) ILIKE ''%'' || $1[2] || ''%''
+      ORDER BY s.ClientName, s.LastName, s.AccountNumber'
+  END;
+BEGIN
+  IF SearchType NOT IN (17, 30) AND NOT Everywhere AND ObjectID <> 0 THEN
+    q := 'SELECT x.* FROM (' || q || ') x WHERE ($1[3]::integer = 0 AND x.DivisionID = $1[4]::integer)
+      OR ($1[3]::integer = 1 AND x.ClientID = $1[4]::integer) OR ($1[3]::integer = 2 AND x.GroupID = $1[4]::integer)';
+  END IF;
+  RETURN NEXT tsql_open('search', q, SearchType::text, SearchText, SearchLevel::text, ObjectID::text);
+END $$;
 
 -- ucSearchOwner.LoadData: "EXEC LoadSearchData_Contacts <ClientID>, <ShowPriorOwners>, <UserID>" -> the homeowner
 -- rows its grid shows and its search boxes filter (ClientID 0: every client; prior owners only when asked).
@@ -310,19 +359,24 @@ LANGUAGE sql STABLE AS $$
   WHERE ($1 = 0 OR s.ClientID = $1) AND ($2 OR s.IsCurrent) ORDER BY s.ClientName, s.LastName, s.FirstName
 $$;
 
--- frmSearchAdvanced, Client tab: "EXEC LoadAdvSearchData_Clients <UserID>" -> ClientName, ClientCode, LegalName rows.
+-- frmSearchAdvanced, Client tab: "EXEC LoadAdvSearchData_Clients <UserID>" -> ClientName, ClientCode, LegalName rows: the
+-- associations (module 0) the tree holds and opens on a client dashboard, those saved active (Client.Save writes InActive
+-- beside its Active mark; one never saved holds none) and training clients, as the program's lists of active clients take them.
 CREATE OR REPLACE FUNCTION LoadAdvSearchData_Clients(UserID integer)
 RETURNS TABLE (ClientID integer, ClientName varchar, ClientCode varchar, LegalName varchar)
 LANGUAGE sql STABLE AS $$
-  SELECT c.ClientID, c.ClientName, c.ClientCode, c.LegalName FROM Clients c WHERE NOT c.IsDeleted ORDER BY c.ClientName
+  SELECT c.ClientID, c.ClientName, c.ClientCode, c.LegalName FROM Clients c
+  WHERE NOT c.IsDeleted AND c.MainModule = 0 AND (c.IsTrainingClient OR (c.Active <> '' AND NOT c.InActive)) ORDER BY c.ClientName
 $$;
 
--- frmSearchAdvanced, Group tab: "EXEC LoadAdvSearchData_Groups <UserID>" -> GroupName, GroupCode, ClientName, LegalName rows.
+-- frmSearchAdvanced, Group tab: "EXEC LoadAdvSearchData_Groups <UserID>" -> GroupName, GroupCode, ClientName, LegalName rows:
+-- the groups of the associations the Client tab lists (the tree opens them on a group dashboard).
 CREATE OR REPLACE FUNCTION LoadAdvSearchData_Groups(UserID integer)
 RETURNS TABLE (GroupID integer, ClientID integer, GroupName varchar, GroupCode varchar, ClientName varchar, LegalName varchar)
 LANGUAGE sql STABLE AS $$
   SELECT g.GroupID, g.ClientID, g.GroupName, g.GroupCode, c.ClientName, c.LegalName
-  FROM Groups g JOIN Clients c ON c.ClientID = g.ClientID AND NOT c.IsDeleted WHERE NOT g.IsDeleted ORDER BY c.ClientName, g.GroupName
+  FROM Groups g JOIN Clients c ON c.ClientID = g.ClientID AND NOT c.IsDeleted AND c.MainModule = 0 AND (c.IsTrainingClient OR (c.Active <> '' AND NOT c.InActive))
+  WHERE NOT g.IsDeleted ORDER BY c.ClientName, g.GroupName
 $$;
 
 -- frmSearchAdvanced, Division tab: "EXEC LoadAdvSearchData_Divisions <UserID>" -> Name rows.
