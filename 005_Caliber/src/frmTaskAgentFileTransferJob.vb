@@ -50,7 +50,9 @@ Public Class frmTaskAgentFileTransferJob : Inherits frmTaskAgentJob
         Me.txtUsername.DataBindings.Add(New Binding("EditValue", Job.JobConfigurations(0).FileTransfer, "UserName", True, DataSourceUpdateMode.OnPropertyChanged))
         Me.txtPassword.DataBindings.Add(New Binding("EditValue", Job.JobConfigurations(0).FileTransfer, "Password", True, DataSourceUpdateMode.OnPropertyChanged))
         Me.txtDirectory.DataBindings.Add(New Binding("EditValue", Job.JobConfigurations(0).FileTransfer, "ServerDirectory", True, DataSourceUpdateMode.OnPropertyChanged))
-        Me.txtHostName.DataBindings.Add(New Binding("EditValue", Job.JobConfigurations(0).FileTransfer, "Url", True, DataSourceUpdateMode.OnPropertyChanged))
+        ' A job without a host shows "", what the host name editor holds from its Designer on: Mono's binding shows a null
+        ' Url as DBNull, a change, which it then sends back into the Url (a String) as DBNull.
+        Me.txtHostName.DataBindings.Add(New Binding("EditValue", Job.JobConfigurations(0).FileTransfer, "Url", True, DataSourceUpdateMode.OnPropertyChanged, String.Empty))
         Me.txtPort.DataBindings.Add(New Binding("EditValue", Job.JobConfigurations(0).FileTransfer, "Port", True, DataSourceUpdateMode.OnPropertyChanged))
         Me.lueOutputType.DataBindings.Add(New Binding("EditValue", Job.JobConfigurations(0).FileTransfer, "FileOutputTypeId", True, DataSourceUpdateMode.OnPropertyChanged))
         Me.lueFtpEncryptionType.DataBindings.Add(New Binding("EditValue", Job.JobConfigurations(0).FileTransfer, "EncryptionId", True, DataSourceUpdateMode.OnPropertyChanged))

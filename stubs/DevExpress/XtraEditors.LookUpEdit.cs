@@ -129,8 +129,10 @@ namespace DevExpress.XtraEditors.Repository
             return p == null ? null : p.GetValue(row);
         }
         internal string FieldText(object row, string field) => Convert.ToString(Field(row, field));
-        internal object ValueOf(object row) => valueMember.Length == 0 ? row : Field(row, valueMember);
-        internal string DisplayOf(object row) => displayMember.Length == 0 ? Convert.ToString(row) : FieldText(row, displayMember);
+        internal object ValueOf(object row) => valueMember.Length == 0 ? (IsPair(row) ? Field(row, "Key") : row) : Field(row, valueMember);
+        internal string DisplayOf(object row) => displayMember.Length == 0 ? (IsPair(row) ? FieldText(row, "Value") : Convert.ToString(row)) : FieldText(row, displayMember);
+        /// <summary>A dictionary's row (a KeyValuePair): with no members named, its key is the value and its value is shown.</summary>
+        static bool IsPair(object row) => row != null && row.GetType().IsGenericType && row.GetType().GetGenericTypeDefinition() == typeof(KeyValuePair<,>);
         internal int IndexOfValue(object value)
         {
             if (value == null || value is DBNull) return -1;

@@ -87,7 +87,9 @@ namespace DevExpress.XtraEditors
             set
             {
                 value = ConvertEditValue(value);
-                if (Equals(value, editValue) || (value is DBNull && editValue is DBNull)) { UpdateDisplay(); return; }
+                // null and DBNull are both the empty value: one for the other is no edit. (A data binding under Mono
+                // formats a source's null as DBNull, and an edit event would send that DBNull back into the source.)
+                if (Equals(value, editValue) || ((value == null || value is DBNull) && (editValue == null || editValue is DBNull))) { UpdateDisplay(); return; }
                 var ch = new ChangingEventArgs(editValue, value);
                 OnEditValueChanging(ch);
                 if (ch.Cancel) { UpdateDisplay(); return; }

@@ -403,7 +403,9 @@ namespace DevExpress.XtraGrid.Views.Base
             {
                 var e = new CustomColumnDataEventArgs(column, listSourceRowIndex, null, true, list[listSourceRowIndex]);
                 CustomUnboundColumnData?.Invoke(this, e);
-                return e.Value;
+                // A field of the data source under the column's name is shown where the handler gives no value (DevExpress
+                // binds such a column to the field).
+                return e.Value ?? (FieldType(column.FieldName) != null ? ReadField(list[listSourceRowIndex], column.FieldName) : null);
             }
             return ReadField(list[listSourceRowIndex], column.FieldName);
         }

@@ -59,8 +59,12 @@ namespace Caliber.TaskAgent.Models
                     return "Error";
 
                 // The expression is read in UTC, then the next fire time is shown in local time.
-                // If no future fire time exists, Value throws.
-                return new Quartz.CronExpression(CronExpression) { TimeZone = TimeZoneInfo.Utc }
+                // If no future fire time exists, Value throws. Its day of week is kept 0-6 (Sunday 0,
+                // System.DayOfWeek, as QuartzCron reads it); Quartz counts 1-7 from Sunday.
+                var cron = new QuartzCron(CronExpression);
+                if (cron.DayOfWeek.IsSet())
+                    cron.DayOfWeek.Value = (int.Parse(cron.DayOfWeek.Value) + 1).ToString();
+                return new Quartz.CronExpression(cron.ToString()) { TimeZone = TimeZoneInfo.Utc }
                     .GetNextValidTimeAfter(DateTime.UtcNow)
                     .Value.LocalDateTime.ToShortDateAndTimeWithTimezoneAbbr();
             }
