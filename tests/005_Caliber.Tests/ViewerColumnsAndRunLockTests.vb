@@ -130,19 +130,43 @@ Public Class ViewerColumnsAndRunLockTests
         Assert.Equal(recordID, CInt(link("LockboxRecordID")))
     End Sub
 
-    ' Master Notification Processes: focusing one process and then another shows the stages of the process focused.
+    ' Master Notification Processes: a process made with File > New Notification Process (its name typed into the
+    ' question) and given a stage (New Stage, Save); focusing one process and then another shows the stages of the
+    ' process focused.
     <Fact>
     Public Sub NotificationProcesses_ShowTheStagesOfTheProcessFocused()
         Dim er As String = ""
-        Assert.True(mDB.Data.ExecuteSQL("INSERT INTO NotificationProcesses (ProcessName, ProcessType, IsDefaultProcess) VALUES ('Parking notices', 0, false);" &
-            "INSERT INTO NotificationStages (ProcessID, SendLetter, FollowUpDays, DisplayOrder, IsDeleted) SELECT ProcessID, false, 7, 1, false FROM NotificationProcesses WHERE ProcessName = 'Parking notices'", er), er)
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(0, AlmeVo.Enums.UserTypes.Employee, "manager", "Welcome1")
+        Assert.True(mDB.Data.Login(er), er) ' the manager, whose role may manage the processes
         Sta.Run(Sub()
-                    Using f As New Caliber.frmMasterNotificationProcesses()
+                    Using f As New Caliber.frmMasterNotificationProcesses(),
+                          answerer = Answer(Sub(d)
+                                                Dim all As New List(Of Control), walk As Action(Of Control) = Nothing
+                                                walk = Sub(c)
+                                                           For Each x As Control In c.Controls
+                                                               all.Add(x)
+                                                               walk(x)
+                                                           Next
+                                                       End Sub
+                                                walk(d)
+                                                Dim name = all.OfType(Of TextBox)().FirstOrDefault()
+                                                If name IsNot Nothing Then name.Text = "Parking notices"
+                                                all.OfType(Of Button)().FirstOrDefault(Function(b) b.Visible AndAlso {"OK", "Yes"}.Contains(b.Text.Replace("&", "")))?.PerformClick()
+                                            End Sub)
                         f.Show()
                         Dim tree = Field(Of ControlsLib.DJTreeView)(f, "tvMain")
                         Dim grid = Field(Of ControlsLib.DJDataGridView)(f, "dgMain")
+                        Dim nodes As Func(Of IEnumerable(Of DevExpress.XtraTreeList.Nodes.TreeListNode), IEnumerable(Of DevExpress.XtraTreeList.Nodes.TreeListNode)) = Nothing
+                        nodes = Function(level) level.SelectMany(Function(n) {n}.Concat(nodes(n.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)())))
+                        Dim node = Function(name As String) nodes(tree.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)()).Distinct().Single(Function(n) CStr(n.GetDisplayText(0)) = name)
+                        tree.FocusedNode = node("Courtesy letters")
+                        Click(f, "tsFileNewNotificationProcess")
+                        tree.FocusedNode = node("Parking notices")
+                        Click(f, "NewStageToolStripMenuItem")
+                        Field(Of Object)(f, "nudFollowUp").Value = 7
+                        Click(f, "btnSave")
                         For Each p In {("Courtesy letters", 2), ("Parking notices", 1), ("Courtesy letters", 2)}
-                            tree.FocusedNode = tree.Nodes.Single(Function(n) CStr(n.GetDisplayText(0)) = p.Item1)
+                            tree.FocusedNode = node(p.Item1)
                             Assert.Equal(p.Item1, CType(tree.SelectedNode.Tag, Object).ProcessName)
                             Assert.Equal(p.Item2, grid.AllRows.Count)
                         Next
