@@ -82,7 +82,7 @@ Public Class ClosedPeriodAndSignInTests
     End Sub
 
     ' Generate Sign-in Sheet on Willow Creek HOA with no saved sheet settings: the options open with
-    ' the default sort (SortByTypes.UnitNumber, now LotNumber) ticked as Lot Number.
+    ' the default sort (SortByTypes.LotNumber) ticked as Lot Number.
     <Fact>
     Public Sub SignInSheetOptions_NewSettings_TickLotNumber()
         Dim lot As Boolean = False

@@ -31,10 +31,6 @@ Public Class ConnectLiveImageTests
                                            End Sub))
     End Sub
 
-    Private Shared Sub SetMember(o As Object, name As String, value As Object)
-        o.GetType().GetField(name, Any).SetValue(o, value)
-    End Sub
-
     ' The payment (ledger entry GLTransactionID gl) with a lockbox document of the given type.
     Private Function PaymentWithDocument(gl As Integer, docType As Integer) As Integer
         Dim id = CInt(mDB.Read("SELECT ARTransactionID FROM ARTransactions WHERE GLTransactionID = ?", gl).Rows(0)(0))
@@ -48,36 +44,50 @@ Public Class ConnectLiveImageTests
         Dim gv = CType(Member(ledger, "gvmain"), DevExpress.XtraGrid.Views.Grid.GridView)
         gv.ClearSelection()
         gv.SelectRow(i)
-        Invoke(ledger, "ContextMenuStrip1_Opening", Nothing, New CancelEventArgs())
+        Dim menu = CType(Member(ledger, "ContextMenuStrip1"), ContextMenuStrip)
+        menu.Show(ledger, New Drawing.Point(40, 40))
+        menu.Close()
     End Sub
 
     ' Willow Creek HOA, WCH-0002's ledger: its $100.00 payment with a coupon in the lockbox offers View
-    ' Coupon (LockboxDocumentTypes.Remittance, now Coupon), and View Coupon loads it from ConnectLive
-    ' (LockboxSources.ELMENIA, now ELMENIAConnectLive, the value GetAutoLockboxSource gives).
+    ' Coupon (LockboxDocumentTypes.Coupon), and View Coupon loads it from ConnectLive
+    ' (LockboxSources.ELMENIAConnectLive, the value GetAutoLockboxSource gives).
     <Fact>
     Public Sub AccountLedger_PaymentWithCoupon_ViewCouponLoadsFromConnectLive()
         Dim id = PaymentWithDocument(1005, 2)
-        Caliber.Globals.gCore.LoadStubs()
+        Dim offered As Boolean = False, status As String = "", started As Boolean = False
         Sta.Run(Sub()
-                    Using f As New Caliber.frmTransactionAccount()
-                        SetMember(f, "mCurUnitAccount", New Common_Objects.UnitAccount() With {.ID = 2})
-                        SetMember(f, "mCurUnitTransactionAccount", New Common_Objects.TransactionAccount() With {.TAcctID = 1})
-                        SetMember(f, "bIsNormal", True)
-                        Invoke(f, "LoadThisTransactionAccount")
-                        RightClick(f, id)
-                        Assert.True(CType(Member(f, "ViewCouponToolStripMenuItem"), ToolStripMenuItem).Available)
-                        Click(f, "ViewCouponToolStripMenuItem")
-                        Dim status = Member(f, "fStatus")
-                        Assert.NotNull(status)
-                        Assert.StartsWith("Loading coupon from ConnectLive!", CType(Member(status, "lblMessage"), Control).Text)
+                    Caliber.Globals.fMain = New Caliber.frmMain()
+                    Caliber.Globals.gCore.LoadStubs()
+                    Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(Caliber.Globals.gCore.Clients.Cast(Of Common_Objects.Client)().First(Function(c) c.ClientID = 1))
+                    Caliber.Globals.gCore.CurrentUnitAccount = Common_Objects.CommonFunctions.LoadUnitAccount(2)
+                    Caliber.Globals.gCore.CurrentUnitAccount.LoadUnit("")
+                    Using host As New Form(), summary As New Caliber.frmUnitAccountTransactionAccounts(), ticker As New Timer With {.Interval = 300, .Enabled = True}
+                        AddHandler ticker.Tick, Sub()
+                                                    Dim d = Application.OpenForms.OfType(Of Caliber.frmTransactionAccount)().FirstOrDefault(Function(f) f.Visible)
+                                                    If d Is Nothing OrElse started OrElse Member(d, "SourceDT") Is Nothing Then Return
+                                                    started = True
+                                                    RightClick(d, id)
+                                                    offered = CType(Member(d, "ViewCouponToolStripMenuItem"), ToolStripMenuItem).Available
+                                                    Click(d, "ViewCouponToolStripMenuItem")
+                                                    Dim st = Member(d, "fStatus")
+                                                    If st IsNot Nothing Then status = CType(Member(st, "lblMessage"), Control).Text
+                                                    d.Close()
+                                                End Sub
+                        host.Controls.Add(summary)
+                        host.Show()
+                        summary.SelectUnitAccount()
+                        summary.OpenAccount(1)
                     End Using
                 End Sub)
+        Assert.True(offered)
+        Assert.StartsWith("Loading coupon from ConnectLive!", status)
     End Sub
 
     ' Harbor View Rentals, HVR-0101's owner ledger: its $200.00 payment with a check image in the
-    ' lockbox offers View Check (LockboxDocumentTypes.Item, now Check), and View Coupon loads from
-    ' ConnectLive (LockboxSources.Alliance, now ELMENIAConnectLive); the payment's record shows View
-    ' Check too (CheckImage, from CheckImageFrontPayment, now Check).
+    ' lockbox offers View Check (LockboxDocumentTypes.Check), and View Coupon loads from
+    ' ConnectLive (LockboxSources.ELMENIAConnectLive); the payment's record shows View
+    ' Check too (CheckImage, from its Check document).
     <Fact>
     Public Sub RentalLedger_PaymentWithCheck_ViewCheck_AndViewCouponFromConnectLive()
         Dim id = PaymentWithDocument(1009, 0)
@@ -118,8 +128,7 @@ Public Class ConnectLiveImageTests
     End Sub
 
     ' A ConnectLive lockbox batch posted (AutomatedBankingIntegration, ConnectLive): its check
-    ' documents are written to the lockbox documents (the CaliberServiceAPI case, now
-    ' ELMENIAConnectLive).
+    ' documents are written to the lockbox documents (the ELMENIAConnectLive case).
     <Fact>
     Public Sub ConnectLiveBatch_WritesItsCheckDocuments()
         Dim docs As New List(Of ZalnoTia.LockboxDocumentTransaction) From {

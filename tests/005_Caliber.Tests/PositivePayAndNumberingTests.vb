@@ -44,9 +44,9 @@ Public Class PositivePayAndNumberingTests
 
     ' Master Bank List, First Community Bank (positive pay type 4, CaliberDefault, in the sample book)
     ' with a reference code saved for its ACH file header (as the ACH settings form saves it,
-    ' R1RefCode): its positive pay format shows as "Caliber Default" (CalBELAlt, now CaliberDefault),
+    ' R1RefCode): its positive pay format shows as "Caliber Default" (CaliberDefault),
     ' each format listed once by its bank's name (no "NoSetup", "CABBank1", "ACB" or "CABFixedLen");
-    ' its pre-note's file header carries the reference code (R5CompanyNameAsReference, now R1RefCode).
+    ' its pre-note's file header carries the reference code (R1RefCode).
     ' With the list's Association Capital Bank as its type, its positive pay file (as AP > Create
     ' Positive Pay File makes it) has that bank's layout, record type 62 (ACB, now
     ' AssociationCapitalBank), for check 2001 of Harbor View Rentals.
@@ -86,9 +86,9 @@ Public Class PositivePayAndNumberingTests
                       header.Substring(Math.Min(86, header.Length)).Trim(), pospay.Trim()})
     End Sub
 
-    ' Management Company Settings, account numbering: Manual saved (as NoSetting, now Manual) opens
+    ' Management Company Settings, account numbering: Manual saved (as Manual) opens
     ' again ticked as Manual, and No Prefix saved (NoPrefixSetting) opens again ticked as No Prefix
-    ' (loaded as None, now AutoWithNoPrefix).
+    ' (loaded as AutoWithNoPrefix).
     <Fact>
     Public Sub CompanySettings_ManualAndNoPrefixNumbering_OpenAgainAsSaved()
         Dim back As New List(Of Boolean)
