@@ -77,9 +77,7 @@ Public Class AssociationsJobTests2
                                                       .InspectorID = 1, .ViolationDate = New Date(2026, 2, 3), .Description = "Trash cans left at the curb"}
         Dim er As String = ""
         Assert.True(v.Save(er), er)
-        Dim ds As New DataSet
-        Assert.True(mDB.Data.SelectFill("EXEC LoadViolation " & v.ViolationID, "Vio", ds, er), er)
-        Dim row = Assert.Single(ds.Tables("Vio").Rows.Cast(Of DataRow))
+        Dim row = Assert.Single(mDB.Read("EXEC LoadViolation ?", v.ViolationID).Rows.Cast(Of DataRow))
         Dim back As New Common_Objects.Violation(row)
         Assert.Equal("V-26-0001|2|2026-02-03|Trash cans left at the curb", back.ViolationNumber & "|" & back.UnitAccountID & "|" & back.ViolationDate.ToString("yyyy-MM-dd") & "|" & back.Description)
         Assert.Equal("Maria Lopez", CStr(row("Inspector")))

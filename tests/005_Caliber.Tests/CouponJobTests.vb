@@ -57,8 +57,7 @@ Public Class CouponJobTests
     ' included, as the run's question answered Yes): a line for each home with its account number
     ' (transaction account appended) and the record's amount, in the file named by the bank codes.
     Private Sub CouponFileOfTheChosenRecords(folder As String)
-        Dim er As String = ""
-        Assert.True(mDB.Data.ExecuteSQL("UPDATE ClientCouponSettings SET ClientCouponTypeID = " & CInt(AlmeVo.Enums.CouponTypes.BankACountBAM08008_009) & ", BACClientCode = '77', BACClientSuffix = '12'", er), er)
+        mDB.Read("UPDATE ClientCouponSettings SET ClientCouponTypeID = ?, BACClientCode = '77', BACClientSuffix = '12'", CInt(AlmeVo.Enums.CouponTypes.BankACountBAM08008_009))
         Dim cco As New BelteLin.ClientCouponOutput(1, ChosenRecords(), mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, False, Today, Today, 3)
         Dim result = cco.OutputFile("", folder, "", Nothing, True, Today, False).Result
         Assert.True(result.Item1, result.Item2)

@@ -17,9 +17,7 @@ Public Class LedgerTableInputJobTests
     End Sub
 
     Private Function Entries(ParamArray ids As Integer()) As List(Of ARTransaction)
-        Dim ds As New DataSet, er As String = ""
-        Assert.True(mDB.Data.SelectFill("SELECT * FROM ARTransactions WHERE ARTransactionID IN (" & String.Join(",", ids) & ")", "BD", ds, er), er)
-        Return ds.Tables("BD").Rows.Cast(Of DataRow).Select(Function(r) New ARTransaction(r, 1)).ToList()
+        Return mDB.Read("SELECT * FROM ARTransactions WHERE ARTransactionID IN (" & String.Join(",", ids.Select(Function(i) "?")) & ")", ids.Cast(Of Object)().ToArray()).Rows.Cast(Of DataRow).Select(Function(r) New ARTransaction(r, 1)).ToList()
     End Function
 
     Private Function Handler(entries As List(Of ARTransaction)) As McbReversalHandler

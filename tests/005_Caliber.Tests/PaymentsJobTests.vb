@@ -69,11 +69,9 @@ Public Class PaymentsJobTests
         Assert.True(del.Save(er), er)
         Assert.True(del.DelinquencyID > 0)
 
-        Dim ds As New DataSet
-        Assert.True(mDB.Data.SelectFill("EXEC LoadDelinquency " & del.DelinquencyID & ", 1", "D", ds, er), er)
-        Dim back As New Delinquency.Delinquency(Assert.Single(ds.Tables("D").Rows.Cast(Of DataRow)))
+        Dim back As New Delinquency.Delinquency(Assert.Single(mDB.Read("EXEC LoadDelinquency ?, 1", del.DelinquencyID).Rows.Cast(Of DataRow)))
         Assert.Equal("2|901|Standard Collections|2026-03-01|False", back.UnitAccountID & "|" & back.ProcessID & "|" & back.ProcessName & "|" & back.DelinquencyDate.ToString("yyyy-MM-dd") & "|" & back.Closed)
-        Assert.Equal(9011, CInt(Scalar("SELECT StageID FROM Delinquencies WHERE DelinquencyID = " & del.DelinquencyID)))
+        Assert.Equal(9011, CInt(mDB.Read("SELECT StageID FROM Delinquencies WHERE DelinquencyID = ?", del.DelinquencyID).Rows(0)(0)))
     End Sub
 
     ' Collection policy (frmCollectionPolicy): the text saved by the form is what the form shows
@@ -185,9 +183,7 @@ Public Class PaymentsJobTests
         Exec("DELETE FROM DepositItems; DELETE FROM Deposits; " &
              "INSERT INTO Deposits (ClientID, BankAccountID, UserID, IsOpen, OpenDate, DepositDate) VALUES (1, 1, 1, false, '2026-01-20', '2026-02-01')")
         Dim deposits = Function(filter As Integer) As DataRow()
-                           Dim ds As New DataSet, er As String = ""
-                           Assert.True(mDB.Data.SelectFill("EXEC LoadDeposits 0, 1, " & filter & ", 1", "D", ds, er), er)
-                           Return ds.Tables("D").Rows.Cast(Of DataRow).ToArray()
+                           Return mDB.Read("EXEC LoadDeposits 0, 1, ?, 1", filter).Rows.Cast(Of DataRow).ToArray()
                        End Function
         Assert.Empty(deposits(0))
         Dim closed As New Common_Objects.Deposit(Assert.Single(deposits(1)))

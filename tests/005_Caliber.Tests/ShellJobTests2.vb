@@ -82,8 +82,7 @@ Public Class ShellJobTests2
         Dim back As New CommonClasses.Contact(Cp) With {.ContactID = id}
         Assert.Equal({"Leo Lopez"}, back.FamilyMembers.Select(Function(m) m.Name).ToArray())
         Assert.Equal({"Biscuit"}, back.Pets.Select(Function(p) p.Name).ToArray())
-        Dim name As Object = Nothing
-        Assert.True(mDB.Data.SelectScalarObject("SELECT DisplayName FROM Contacts WHERE ContactID = " & id, name, "s", er), er)
+        Dim name As Object = mDB.Read("SELECT DisplayName FROM Contacts WHERE ContactID = ?", id).Rows(0)(0)
         Assert.Equal("Rosa M. Lopez", CStr(name))
     End Sub
 

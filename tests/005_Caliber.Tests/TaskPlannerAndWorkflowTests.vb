@@ -123,8 +123,7 @@ Public Class TaskPlannerAndWorkflowTests
         Dim doc = docs.Single()
         doc.ItemID = 1
         Assert.True(doc.Save(New CaliberData.ConnectionParameters(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, SharedObjects.Globals.gUsr), er), er)
-        Dim n As Integer
-        Assert.True(mDB.Data.SelectScalarInteger("SELECT length(DocBlob) FROM Documents WHERE DocumentID = " & doc.ID, n, er), er)
+        Dim n = CInt(mDB.Read("SELECT length(DocBlob) FROM Documents WHERE DocumentID = ?", doc.ID).Rows(0)(0))
         Assert.Equal(IO.File.ReadAllBytes(file).Length, n)
     End Sub
 End Class

@@ -61,7 +61,7 @@ Public Class WorkQueueJobTests
         Dim row = ds.Tables("A").Rows.Cast(Of DataRow).Last(Function(r) CStr(r("AlertText")).EndsWith("Pool is closed today"))
         Dim alert As New Alerts.Alert(row)
         Assert.True(alert.AlertID > 0)
-        Assert.True(mDB.Data.ExecuteSQL("EXEC [SetAlertLinkHandled] " & alert.AlertID & ", 1", er), er)
+        Assert.True(mDB.Data.ExecuteSP("[SetAlertLinkHandled]", {AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, alert.AlertID, "@AlertID"), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 1, "@UserID")}, er), er)
         ds = New DataSet
         Assert.True(mDB.Data.SelectFill("EXEC [GetNewUserAlerts] 1, '2000-01-01'", "A", ds, er), er)
         Assert.DoesNotContain(ds.Tables("A").Rows.Cast(Of DataRow), Function(r) CInt(r("AlertID")) = alert.AlertID)

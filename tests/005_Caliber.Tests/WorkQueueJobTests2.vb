@@ -16,10 +16,8 @@ Public Class WorkQueueJobTests2
         SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
     End Sub
 
-    Private Function Scalar(sql As String) As Integer
-        Dim er As String = "", v As Integer = 0
-        Assert.True(mDB.Data.SelectScalarInteger(sql, v, er), er)
-        Return v
+    Private Function Scalar(sql As String, ParamArray values As Object()) As Integer
+        Return CInt(mDB.Read(sql, values).Rows(0)(0))
     End Function
 
     ' Alerts (AlertEngine): an alert kind set up for one association hands a note alert of that
@@ -28,9 +26,11 @@ Public Class WorkQueueJobTests2
     Public Sub AnAlertForTheConfiguredAssociation_ReachesTheSubscriber()
         Dim er As String = ""
         Const kind = AlmeVo.Enums.AlertEventTypes.NotificationForNoteInsertsWithOverridesForClientID
-        Dim typeID = Scalar("EXEC SaveAlertType 0, " & CInt(kind) & ", 'Notes of the first association', 1, 'Notes'")
-        Assert.True(mDB.Data.ExecuteSQL("EXEC SaveAlertParameter " & typeID & ", 0, 'ClientID', '1', true, 1", er), er)
-        Assert.True(mDB.Data.ExecuteSQL("EXEC SaveAlertSubscription " & typeID & ", 1, true, 1", er), er)
+        Dim typeID = Scalar("EXEC SaveAlertType 0, ?, 'Notes of the first association', 1, 'Notes'", CInt(kind))
+        Assert.True(mDB.Data.ExecuteSP("SaveAlertParameter", {AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, typeID, "@AlertTypeID"), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 0, "@ParameterID"),
+            AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.VarChar, "ClientID", "@ParameterName"), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.VarChar, "1", "@ParameterValue"), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Boolean, True, "@Active"), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 1, "@UserID")}, er), er)
+        Assert.True(mDB.Data.ExecuteSP("SaveAlertSubscription", {AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, typeID, "@AlertTypeID"), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 1, "@UserID"),
+            AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Boolean, True, "@Active"), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 1, "@CreatedBy")}, er), er)
         Dim engine As New Alerts.AlertEngine(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType)
         Dim sent As New List(Of Integer)
         For Each client In {1, 2}
