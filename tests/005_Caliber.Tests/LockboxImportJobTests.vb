@@ -25,7 +25,7 @@ Public Class LockboxImportJobTests
                         TaskAgentJobForms.Ctl(f, "txtName").Text = "Lockbox " & bank
                         TaskAgentJobForms.Pick(f, "lueBanks", bank)
                         TaskAgentJobForms.Pick(f, "lueBankServices", bank)
-                        TaskAgentJobForms.Click(f, "btnSave")
+                        Sta.Click(f, "btnSave")
                         Assert.Equal(DialogResult.OK, f.DialogResult)
                     End Using
                 Next
@@ -93,9 +93,5 @@ Friend Module TaskAgentJobForms
     ' A user's pick in a lookup: the item of that value.
     Friend Sub Pick(f As Form, name As String, value As Object)
         DirectCast(Ctl(f, name), DevExpress.XtraEditors.LookUpEdit).EditValue = value
-    End Sub
-
-    Friend Sub Click(f As Form, name As String)
-        DirectCast(Ctl(f, name), Button).PerformClick()
     End Sub
 End Module

@@ -33,7 +33,7 @@ Public Class TaskAgentBankJobTests
                         Next
                     Next
                     If f.Controls.Find("lueOutputType", True).Any() Then TaskAgentJobForms.Pick(f, "lueOutputType", 1)
-                    TaskAgentJobForms.Click(f, "btnSave")
+                    Sta.Click(f, "btnSave")
                     Assert.Equal(DialogResult.OK, f.DialogResult)
                 End Using
                 Dim job = agent.GetScheduledJobs(0).Single()

@@ -19,7 +19,7 @@ Public Class TaskAgentJobHistoryTests
             Sub(agent, boxes)
                 Using f As New Caliber.frmTaskAgentPaymentsJob(agent, 0, Caliber.TaskAgentJobType.ApplicationOfPaymentsJob)
                     f.Show()
-                    TaskAgentJobForms.Click(f, "btnSave")
+                    Sta.Click(f, "btnSave")
                 End Using
                 Dim job = agent.GetScheduledJobs(0).Single()
                 Using history As New Caliber.frmTaskAgentJobHistory(agent, job.ScheduledJobId)

@@ -23,7 +23,7 @@ Public Class WeeklyTaskScheduleTests
                     DirectCast(TaskAgentJobForms.Ctl(f, "timeEditSchedule"), DevExpress.XtraEditors.BaseEdit).EditValue = Date.Today.AddHours(12)
                     TaskAgentJobForms.Pick(f, "lueDaysOfWeek", CInt(DayOfWeek.Friday))
                     Assert.Equal("Friday", TaskAgentJobForms.Ctl(f, "lueDaysOfWeek").Text)
-                    TaskAgentJobForms.Click(f, "btnSave")
+                    Sta.Click(f, "btnSave")
                     Assert.Equal(DialogResult.OK, f.DialogResult)
                 End Using
                 Using jobs As New Telmevia.frmTaskAgentJobs(3)
