@@ -1,0 +1,71 @@
+Imports Xunit
+
+' The coupon queue: coupons queued for two Willow Creek homes as a homeowner's Send Coupon Book queues them (Output to
+' Queue: QueuedCoupon.Save), listed by View Pending Queued Coupons and written by Output Queued Coupons (the
+' association's Optimal coupon list).
+Public Class CouponQueueJobTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Caliber.Globals.DT = mDB.Data
+        Common_Objects.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(0, AlmeVo.Enums.UserTypes.Employee, "manager", "Welcome1")
+        Dim er As String = ""
+        Assert.True(mDB.Data.Login(er), er)
+        Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
+        Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+        For Each account In {1, 2}
+            Assert.True(New BelteLin.QueuedCoupon With {.ClientID = 1, .UnitAccountID = account, .TAcctID = 1, .Frequency = AlmeVo.Enums.StatementFrequencies.Quarterly,
+                                                        .StartDate = New Date(2027, 1, 1), .EndDate = New Date(2027, 12, 31), .Amount = 150D, .CouponDate = New Date(2027, 1, 1)}.Save(er), er)
+        Next
+    End Sub
+
+    ' The pending list names each queued coupon's owner.
+    <Fact>
+    Public Sub PendingQueue_NamesEachCouponsOwner()
+        Dim owners As String() = Nothing
+        Sta.Run(Sub()
+                    Using f As New Caliber.FrmPendingCouponQueue()
+                        f.Show()
+                        Dim grid = CType(f.Controls.Find("dgCoupons", True)(0), Windows.Forms.DataGridView)
+                        owners = grid.Rows.Cast(Of Windows.Forms.DataGridViewRow)().Select(Function(r) CStr(r.Cells(2).Value)).ToArray()
+                    End Using
+                End Sub)
+        Assert.Equal({"James Carter", "Ana Silva"}, owners)
+    End Sub
+
+    ' The coupon list carries each coupon's due date, late date (Willow Creek's 15 late days after it) and scan line.
+    <Fact>
+    Public Sub OutputQueuedCoupons_WritesEachCouponsDatesAndScanLine()
+        Dim er As String = "", folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "coupon-queue-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        Dim oldHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", folder)
+        Try
+            Assert.True(New CaliberData.ConnectionSettings With {.ConnectionString = mDB.Data.ConnectionString, .ConnectionType = AlmeVo.Enums.ConnectionTypes.DirectOnly}.Save(er), er)
+            Caliber.Globals.gCore.LoadStubs()
+            Dim result = New BelteLin.OutputQueuedCoupons(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType).OutputCouponsFromQueue(folder, "", 3, Caliber.Globals.gCore.Clients).Result
+            Assert.True(result.ReturnValue, result.ErrorMsg)
+            GC.Collect()
+            GC.WaitForPendingFinalizers()
+            Dim rows As New List(Of String())
+            Using csv As New Microsoft.VisualBasic.FileIO.TextFieldParser(IO.Directory.GetFiles(folder, "Optimal_Coupons_*.csv", IO.SearchOption.AllDirectories).Single()) With {.Delimiters = {","}, .HasFieldsEnclosedInQuotes = True}
+                Do Until csv.EndOfData : rows.Add(csv.ReadFields()) : Loop
+            End Using
+            Dim header = rows(0).ToList()
+            Dim coupons = rows.Skip(1).ToArray()
+            Assert.Equal(2, coupons.Length)
+            Assert.All(coupons, Sub(c)
+                                    Assert.Equal("01/01/2027", c(header.IndexOf("Due Date")))
+                                    Assert.Equal("01/16/2027", c(header.IndexOf("Late Date")))
+                                    Assert.StartsWith("0412", c(header.IndexOf("Scanline")))
+                                End Sub)
+        Finally
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", oldHome)
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+End Class

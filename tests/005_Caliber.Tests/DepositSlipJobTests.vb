@@ -1,0 +1,68 @@
+Imports System.Windows.Forms
+Imports Xunit
+
+' The deposit slip: the sample's open deposit of Willow Creek HOA (two checks), opened from the Deposits Viewer's list,
+' and its Generate Deposit Slip (the date asked for, then the print dialog's OK) printed through the stand-in print
+' queue. With the stand-in services up (a printer among them), a run of its own (.ci/test: the trait Needs=services).
+<Trait("Needs", "services")>
+Public Class DepositSlipJobTests
+    Implements IClassFixture(Of LocalDatabase), IClassFixture(Of StandInServices)
+
+    Private ReadOnly mDB As LocalDatabase
+    Private ReadOnly mQueue As StandInServices
+
+    Public Sub New(db As LocalDatabase, queue As StandInServices)
+        mDB = db
+        mQueue = queue
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+        Caliber.Globals.DT = mDB.Data
+        Common_Objects.Globals.DT = mDB.Data
+        Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
+        Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+        Caliber.Globals.gCore.LoadStubs()
+        Caliber.Globals.gDepositSettings = New Common_Objects.DepositSettings()
+    End Sub
+
+    ' The page holds the slip's one picture, its three copies side by side down the page, none over another.
+    <Fact>
+    Public Sub DepositSlip_PrintsOneSlipPicture()
+        Sta.Run(Sub()
+                    Dim ds As New DataSet, er As String = ""
+                    Assert.True(mDB.Data.SelectFill("EXEC LoadDeposits 0, 0, 0, 1", "D", ds, er), er)
+                    Using f As New Caliber.frmDepositItems(New Common_Objects.Deposit(ds.Tables("D").Rows(0))), answer As New Timer With {.Interval = 300, .Enabled = True}
+                        Dim started As Boolean = False
+                        AddHandler answer.Tick, Sub()
+                                                    For Each d As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal AndAlso x.Tag Is Nothing).ToArray()
+                                                        If d Is f Then
+                                                            If started Then Continue For
+                                                            started = True
+                                                            f.BeginInvoke(New Action(Sub()
+                                                                                         f.bbiDepositSlip.PerformClick()
+                                                                                         f.Close()
+                                                                                     End Sub))
+                                                            Continue For
+                                                        End If
+                                                        d.Tag = "answered"
+                                                        If TypeOf d Is SharedObjects.frmSelectDate Then
+                                                            CType(d.GetType().GetField("_btnSave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(d), Button).PerformClick()
+                                                        ElseIf d.AcceptButton IsNot Nothing Then
+                                                            d.AcceptButton.PerformClick()
+                                                        Else
+                                                            Dim ok = d.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Visible AndAlso (b.Text = "OK" OrElse b.Text = "&OK"))
+                                                            If ok IsNot Nothing Then ok.PerformClick() Else d.Tag = Nothing
+                                                        End If
+                                                    Next
+                                                End Sub
+                        f.ShowDialog()
+                    End Using
+                End Sub)
+        Dim pdf = Assert.Single(StandInServices.WaitFor(Function() mQueue.Printed, 1))
+        Dim list As New Diagnostics.Process With {.StartInfo = New Diagnostics.ProcessStartInfo("pdfimages", "-list """ & pdf & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}}
+        list.Start()
+        Dim images = list.StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Skip(2).Select(Function(l) l.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)).ToArray()
+        list.WaitForExit()
+        ' Columns: page num type width height ... object ID.
+        Assert.Equal({"2550x1050"}, images.Select(Function(i) i(3) & "x" & i(4)).Distinct().ToArray())
+        Assert.Single(images.Select(Function(i) i(10)).Distinct())
+    End Sub
+End Class
