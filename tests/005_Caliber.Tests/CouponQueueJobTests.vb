@@ -17,6 +17,11 @@ Public Class CouponQueueJobTests
         Assert.True(mDB.Data.Login(er), er)
         Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+        If CLng(mDB.Read("SELECT count(*) FROM CouponQueue WHERE ClientID = ?", 1).Rows(0)(0)) = 0 Then Queue()
+    End Sub
+
+    Private Sub Queue()
+        Dim er As String = ""
         For Each account In {1, 2}
             Assert.True(New BelteLin.QueuedCoupon With {.ClientID = 1, .UnitAccountID = account, .TAcctID = 1, .Frequency = AlmeVo.Enums.StatementFrequencies.Quarterly,
                                                         .StartDate = New Date(2027, 1, 1), .EndDate = New Date(2027, 12, 31), .Amount = 150D, .CouponDate = New Date(2027, 1, 1)}.Save(er), er)

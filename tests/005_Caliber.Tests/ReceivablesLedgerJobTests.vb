@@ -14,7 +14,10 @@ Public Class ReceivablesLedgerJobTests
         Caliber.Globals.DT = mDB.Data
         Common_Objects.Globals.DT = mDB.Data
         DataImport.Globals.DT = mDB.Data
-        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(0, AlmeVo.Enums.UserTypes.Employee, "manager", "Welcome1")
+        Dim er As String = ""
+        Assert.True(mDB.Data.Login(er), er)
+        Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
     End Sub
 
