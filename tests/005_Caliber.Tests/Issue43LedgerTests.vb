@@ -46,19 +46,19 @@ Public Class Issue43LedgerTests
         Return ds.Tables("G").Rows.Cast(Of DataRow)().Select(Function(r) String.Join(" ", r.ItemArray.Select(Function(v) Convert.ToString(v, Globalization.CultureInfo.InvariantCulture)))).ToArray()
     End Function
 
-    ' Chart of accounts > View (frmGLViewer.LoadForm): the viewer opens and lists the assessment
-    ' income account's three charges.
+    ' Chart of accounts > View (frmGLViewer.LoadForm): the viewer opens and lists the homeowner
+    ' receivables account's two payments (the cash-basis charges post no GL).
     <Fact>
     Public Sub GLViewer_ListsTheAccountsGLRows()
         Dim client As New Common_Objects.Client(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1)
         Sta.Run(Sub()
                     Using f As New Caliber.frmGLViewer()
-                        f.LoadForm(Account(1, "4000"), client, False, Drawing.Point.Empty, New Drawing.Size(1000, 600))
+                        f.LoadForm(Account(1, "1200"), client, False, Drawing.Point.Empty, New Drawing.Size(1000, 600))
                         Dim view As Object = CType(Member(f, "_dgMainGL"), ControlsLib.DJDataGridView).MainView
                         Dim shown = Enumerable.Range(0, CInt(view.RowCount)).Select(Function(i) String.Join("|", CType(view.Columns, IEnumerable).Cast(Of Object)().Where(Function(c) CBool(c.Visible)).Select(Function(c) CStr(view.GetRowCellDisplayText(i, CStr(c.FieldName)))))).ToArray()
-                        Assert.Equal(3, shown.Length)
-                        Assert.Contains("WCH-0001 Quarterly Assessment", shown(0))
-                        Assert.Contains("WCH-0003 Quarterly Assessment", shown(2))
+                        Assert.Equal(2, shown.Length)
+                        Assert.Contains("WCH-0001 Payment", shown(0))
+                        Assert.Contains("WCH-0002 Payment", shown(1))
                     End Using
                 End Sub)
     End Sub
