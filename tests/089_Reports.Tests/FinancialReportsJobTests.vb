@@ -35,15 +35,15 @@ Public Class FinancialReportsJobTests
         Assert.DoesNotContain("WCH-0001", html)
     End Sub
 
-    ' General ledger: the trial balance of January shows the receivables' debits (charges) and
-    ' credits (payments) and the balance they leave.
+    ' General ledger: the trial balance of January shows the receivables' credits (payments; the
+    ' cash-basis charges post no GL), the cash they raised and the balance they leave.
     <Fact>
     Public Sub GLTrialBalance_ShowsTheMonthsDebitsCreditsAndEndingBalance()
         Dim ids As New ArrayList From {1, 2, 3, 4, 5, 6, 7, 8, 9}
         Dim html = Run(New Reports.GLTrialBalanceReport(mCP, 1, ids, #1/1/2026#, #1/31/2026#, "Trial Balance", "Willow Creek HOA", False))
         Assert.Contains("Homeowner Receivables", html)
-        Assert.Contains("$475.00", html)
-        Assert.Contains("$225.00", html)
+        Assert.Contains("$250.00", html)
+        Assert.Contains(FormatCurrency(-250, 2), html)
     End Sub
 
     ' Budget comparison: January's actuals against the approved 2026 budget, whose grounds maintenance

@@ -39,14 +39,14 @@ Public Class GLTableInputReportsJobTests
     End Sub
 
     ' An account with a balance but no entries in the range still shows, with its balance: cash and
-    ' the assessment income in February.
+    ' the receivables in February.
     <Fact>
     Public Sub GLReportRefined_AnAccountWithoutEntriesInTheRange_ShowsItsBalance()
-        Dim html = Run(New Reports.GLReportRefined(mCP, 1, New ArrayList From {1, 6, 8}, #2/1/2026#, #2/28/2026#, "General Ledger Report", "Willow Creek HOA", False, False, AllSources, False))
+        Dim html = Run(New Reports.GLReportRefined(mCP, 1, New ArrayList From {1, 3, 8}, #2/1/2026#, #2/28/2026#, "General Ledger Report", "Willow Creek HOA", False, False, AllSources, False))
         Assert.Contains("1000 - Operating Cash", html)
         Assert.Contains("$250.00", html)
-        Assert.Contains("4000 - Assessment Income", html)
-        Assert.Contains("($450.00)", html)
+        Assert.Contains("1200 - Homeowner Receivables", html)
+        Assert.Contains("($250.00)", html)
         Assert.DoesNotContain("5000 - Landscaping", html)
     End Sub
 
@@ -65,28 +65,27 @@ Public Class GLTableInputReportsJobTests
     Public Sub GLReportRefinedByCC_ShowsEachCostCentersEntries()
         Dim html = Run(New Reports.GLReportRefinedByCC(mCP, 2, New ArrayList From {12}, #1/1/2026#, #1/31/2026#, "General Ledger Report", "Harbor View Rentals", False,
                                                        New ArrayList From {Operating}, False, AllSources, False))
-        Assert.Contains("HVR-0102 Monthly Owner Dues", html)
         Assert.Contains("HVR-0101 Payment", html)
         Assert.Contains("$200.00", html)
     End Sub
 
-    ' Trial balance by cost center: Harbor View's receivables in January, 400 of dues charged and 200
-    ' paid, on the operating cost center.
+    ' Trial balance by cost center: Harbor View's receivables in January, 200 paid (its cash-basis dues
+    ' post no GL), on the operating cost center.
     <Fact>
     Public Sub GLTrialBalanceCC_ShowsEachAccountsDebitsCreditsAndBalanceByCostCenter()
         Dim html = Run(New Reports.GLTrialBalanceCC(mCP, 2, New ArrayList From {12}, #1/1/2026#, #1/31/2026#, "General Ledger Trial Balance Report", "Harbor View Rentals", False,
                                                     New ArrayList From {Operating}))
-        Assert.Contains("Owner Receivables</td><td align=""left"">1 - Operating</td><td align=""right"">$0.00</td><td align=""right"">$400.00</td><td align=""right"">$200.00</td><td align=""right"">$200.00</td>", html)
+        Assert.Contains("Owner Receivables</td><td align=""left"">1 - Operating</td><td align=""right"">$0.00</td><td align=""right"">$0.00</td><td align=""right"">$200.00</td><td align=""right"">($200.00)</td>", html)
     End Sub
 
     ' With zero balances, the year's income and expenses before the fiscal year start (July) close into
-    ' retained earnings of their cost center (the 400 of dues less the 180 repair bill), and the
+    ' retained earnings of their cost center (the 180 repair bill; the cash-basis dues post no GL), and the
     ' repairs account starts the year at nothing.
     <Fact>
     Public Sub GLTrialBalanceCC_ZeroBalances_CarriesThePriorYearsNetIntoRetainedEarnings()
         Dim html = Run(New Reports.GLTrialBalanceCC(mCP, 2, New ArrayList From {14, 17}, #7/1/2026#, #7/31/2026#, "General Ledger Trial Balance Report", "Harbor View Rentals", True,
                                                     New ArrayList From {Operating}))
-        Assert.Contains("Retained Earnings</td><td align=""left"">1 - Operating</td><td align=""right"">($220.00)</td>", html)
+        Assert.Contains("Retained Earnings</td><td align=""left"">1 - Operating</td><td align=""right"">$180.00</td>", html)
         Assert.Contains("Repairs and Maintenance</td><td align=""left"">1 - Operating</td><td align=""right"">$0.00</td>", html)
     End Sub
 End Class

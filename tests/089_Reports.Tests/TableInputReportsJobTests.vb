@@ -27,8 +27,9 @@ Public Class TableInputReportsJobTests
         Return report.mHTML
     End Function
 
-    ' Budget planning, Operating cost center: the approved 2026 budget, its actuals through November and the projection
-    ' (those plus December's budget) beside the proposed 2027 budget A with its line note; income less expense nets.
+    ' Budget planning, Operating cost center: the approved 2026 budget, its actuals through November (none: the cash-basis
+    ' association's payments are not applied yet) and the projection (those plus December's budget) beside the proposed
+    ' 2027 budget A with its line note; income less expense nets.
     <Fact>
     Public Sub BudgetPlanning_ShowsTheYearsBudgetActualsProjectionAndProposal()
         Dim er As String = "", proposedA As Integer
@@ -37,8 +38,8 @@ Public Class TableInputReportsJobTests
                                                             #11/30/2026 11:59:59 PM#, New ArrayList From {New ComboObj(1, "1 - Operating")}, proposedA, -1, True, 2023))
         Assert.Contains("Budget Planning Report - Operating", html)
         Assert.Contains("2027 Budget A Proposed", html)
-        Assert.Contains("<td>4000 - Assessment Income</td>" & vbLf & "<td align=""right"">$1,800.00</td><td align=""right"">$450.00</td><td align=""right"">$600.00</td><td align=""right"">$1,890.00</td><td align=""left"">Assessment raised 5%</td>", html)
-        Assert.Contains(FormatCurrency(-3600, 2) & "</td><td align=""right"">$475.00</td><td align=""right"">$175.00</td><td align=""right"">" & FormatCurrency(-3810, 2), html)
+        Assert.Contains("<td>4000 - Assessment Income</td>" & vbLf & "<td align=""right"">$1,800.00</td><td align=""right"">$0.00</td><td align=""right"">$150.00</td><td align=""right"">$1,890.00</td><td align=""left"">Assessment raised 5%</td>", html)
+        Assert.Contains(FormatCurrency(-3600, 2) & "</td><td align=""right"">$0.00</td><td align=""right"">" & FormatCurrency(-300, 2) & "</td><td align=""right"">" & FormatCurrency(-3810, 2), html)
     End Sub
 
     ' Cash application by cost center: a payment applied to its charge shows under the charge's income account, one not
