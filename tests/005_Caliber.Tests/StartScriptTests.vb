@@ -1,0 +1,40 @@
+Imports Xunit
+
+' The program's start command (bash 005_Caliber/start.sh): the stand-in services it starts end with the program.
+<Trait("Needs", "services")>
+Public Class StartScriptTests
+
+    ' The program's run under Xvfb is stood for by an xvfb-run (first on the PATH) that notes the process ids the services
+    ' left in services.pids and ends, as the program does when it is closed; each of those processes is gone after start.sh.
+    <Fact>
+    Public Sub StartScript_EndsItsServicesWithTheProgram()
+        Dim root As String = AppDomain.CurrentDomain.BaseDirectory
+        Do Until IO.File.Exists(IO.Path.Combine(root, "005_Caliber/start.sh"))
+            root = IO.Path.GetDirectoryName(root.TrimEnd("/"c))
+        Loop
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "start-script-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(IO.Path.Combine(dir, "bin"))
+        Dim fake As String = IO.Path.Combine(dir, "bin/xvfb-run")
+        IO.File.WriteAllText(fake, "#!/bin/sh" & vbLf & "cp ""$XDG_CONFIG_HOME/Caliber/services.pids"" """ & dir & "/seen""" & vbLf)
+        Process.Start("chmod", "+x " & fake).WaitForExit()
+        Dim info As New ProcessStartInfo("bash", IO.Path.Combine(root, "005_Caliber/start.sh")) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
+        info.EnvironmentVariables("PATH") = IO.Path.Combine(dir, "bin") & ":" & Environment.GetEnvironmentVariable("PATH")
+        info.EnvironmentVariables("XDG_CONFIG_HOME") = IO.Path.Combine(dir, "config")
+        Using p As Process = Process.Start(info)
+            Dim errors = p.StandardError.ReadToEndAsync()
+            p.StandardOutput.ReadToEnd()
+            Assert.True(p.WaitForExit(180000))
+            Dim pids = IO.File.ReadAllLines(IO.Path.Combine(dir, "seen")).Where(Function(l) l <> "").Select(Function(l) CInt(l)).ToArray()
+            Assert.NotEmpty(pids)
+            Dim running = Function() pids.Where(Function(id) IO.File.Exists("/proc/" & id & "/status") AndAlso Not IO.File.ReadAllText("/proc/" & id & "/status").Contains("State:" & vbTab & "Z")).ToArray()
+            WaitFor(Function() running().Length = 0)
+            Dim left = running()
+            For Each id In left
+                Process.GetProcessById(id).Kill()
+            Next
+            Assert.True(left.Length = 0, "still running: " & String.Join(", ", left) & vbLf & errors.Result)
+        End Using
+        IO.Directory.Delete(dir, True)
+    End Sub
+
+End Class
