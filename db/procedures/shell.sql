@@ -278,9 +278,9 @@ CREATE VIEW shell_SearchRows AS
 -- account numbers, division, client, group, codes, AR payment reference (14), violation (15), pass, badge or key (20), vehicle
 -- license (21), parking spaces (22), entity (23), e-mail (28, the contact's Emails), phone (29, its Phones), block or
 -- preferred language (32). A vendor's tax ID is searched where it stands as text (EIN, TaxID): the encrypted FedTaxID that
--- Vendor.Save writes is the program's to read. The mailing address searches (3, 27), e-mail and phone show the contact's mailing address (the
--- unit's where the contact has it the same). The level and ID (0 division, 1 client, 2 group) narrow it unless everywhere
--- is set (vendors serve every client).
+-- Vendor.Save writes is the program's to read. The mailing address searches (3, 27), e-mail and phone show the contact's
+-- mailing address (the unit's where the contact has it the same). The level and ID (0 division, 1 client, 2 group) narrow
+-- it unless everywhere is set (vendors serve every client).
 DROP FUNCTION IF EXISTS Search(integer, boolean, integer, integer, varchar, integer);
 CREATE OR REPLACE FUNCTION Search(SearchType integer, Everywhere boolean, SearchLevel integer, ObjectID integer, SearchText varchar, UserID integer)
 RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
