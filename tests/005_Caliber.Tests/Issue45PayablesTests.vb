@@ -174,10 +174,10 @@ Public Class Issue45PayablesTests
         End Using
     End Sub
 
-    ' Remit Funds to Rental Owners (45.5): ticking Harbor View Rentals lists its owners with what each may be remitted; Post, paid from
-    ' Operating Cash, writes the invoice of Owen Reed's $200 to the owner.
+    ' Remit Funds to Rental Owners (45.5): ticking Harbor View Rentals lists its owners with what each may be remitted (Priya Shah
+    ' paid $200, Owen Reed nothing); Post, paid from Operating Cash, writes the invoice of Priya Shah's $200 to the owner.
     <Fact>
-    Public Sub RemitFunds_ListsHarborViewsOwners_AndPostsTheInvoiceToOwenReed()
+    Public Sub RemitFunds_ListsHarborViewsOwners_AndPostsTheInvoiceToPriyaShah()
         Dim listed As String() = Nothing
         Sta.Run(Sub()
                     Using f As New Caliber.frmRemitFundsForRentalOwners(), answerer As New Timer With {.Interval = 300, .Enabled = True}
@@ -194,9 +194,9 @@ Public Class Issue45PayablesTests
                         f.btnPost.PerformClick()
                     End Using
                 End Sub)
-        Assert.Equal({"Priya Shah|$0.00", "Owen Reed|$200.00"}, listed)
+        Assert.Equal({"Priya Shah|$200.00"}, listed)
         Dim written = mDB.Read("SELECT i.Amount, i.PaymentGLAccountID, a.AccountNumber FROM Invoices i JOIN Accounts a ON a.AccountID = i.PaymentGLAccountID " &
-                               "WHERE i.InvoiceNumber = ? AND i.PayeeID = (SELECT c.ContactID FROM Contacts c WHERE c.DisplayName = ?)", "REMIT", "Owen Reed")
+                               "WHERE i.InvoiceNumber = ? AND i.PayeeID = (SELECT c.ContactID FROM Contacts c WHERE c.DisplayName = ?)", "REMIT", "Priya Shah")
         Assert.Equal({"200|1000"}, written.Rows.Cast(Of DataRow)().Select(Function(r) CDec(r(0)).ToString("0") & "|" & r(2)).ToArray())
     End Sub
 

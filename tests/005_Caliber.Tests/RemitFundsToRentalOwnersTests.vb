@@ -1,0 +1,44 @@
+Imports System.Windows.Forms
+Imports Xunit
+
+' Remit Funds to Rental Owners (frmRemitFundsForRentalOwners, as the AP menu opens it) on the local database (db/setup.sh
+' sample): Harbor View Rentals' owners, Priya Shah (paid $200.00, an ACH bank account on file) and Owen Reed (paid nothing).
+Public Class RemitFundsToRentalOwnersTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+        Caliber.Globals.DT = mDB.Data
+        Common_Objects.Globals.DT = mDB.Data
+        Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
+        Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+        Caliber.Globals.gCore.LoadStubs()
+    End Sub
+
+    ' Ticking Harbor View lists what Priya paid, by ACH; once Post has remitted it, the form opened again lists nothing more
+    ' for her (what was paid out is not remitted twice).
+    <Fact>
+    Public Sub RemittedFunds_AreNotListedAgain()
+        Dim listed As New List(Of String())
+        Sta.Run(Sub()
+                    For Each round In {1, 2}
+                        Using f As New Caliber.frmRemitFundsForRentalOwners(), answerer As New Timer With {.Interval = 300, .Enabled = True}
+                            AddHandler answerer.Tick, Sub()
+                                                          For Each m In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToArray()
+                                                              m.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "OK")?.PerformClick()
+                                                          Next
+                                                      End Sub
+                            f.Show()
+                            f.tvClients.GetNodeList().Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().Single(Function(n) CStr(n.GetValue(0)) = "Harbor View Rentals").Checked = True
+                            listed.Add(f.dgMain.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(1).Value & "|" & r.Cells(3).Value & "|" & r.Cells(6).Value)).ToArray())
+                            If round = 1 Then f.btnPost.PerformClick()
+                        End Using
+                    Next
+                End Sub)
+        Assert.Equal({"Priya Shah|$200.00|ACH"}, listed(0))
+        Assert.Empty(listed(1))
+    End Sub
+End Class
