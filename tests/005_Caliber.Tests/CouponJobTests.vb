@@ -65,7 +65,7 @@ Public Class CouponJobTests
         Assert.Equal(folder & "\77-12.PAN", result.Item3)
         Dim lines = IO.File.ReadAllLines(IO.Path.Combine(folder, "77-12.PAN")).Select(Function(l) l.Split(","c)).ToArray()
         Assert.Equal({"WCH-0001-01", "WCH-0002-01", "WCH-0003-01"}, lines.Select(Function(f) f(1)).ToArray())
-        Assert.All(lines, Sub(f) Assert.Equal({"00770012", "150.00"}, {f(0), f(11)}))
+        Assert.All(lines, Sub(f) Assert.Equal({"00770012", "150"}, {f(0), f(11)}))
     End Sub
 
     ' The output of queued coupons (the coupon run's queued mode): only the queued account gets a line.

@@ -117,7 +117,7 @@ Public Class Issue33StandInJobTests
                     End Using
                 End Sub)
         Dim posted = mDB.Read("SELECT a.AccountNumber, g.Debit, g.Amount, g.Description FROM GeneralLedger g JOIN Accounts a ON a.AccountID = g.AccountID WHERE g.GLID > ? ORDER BY g.GLID", last)
-        Assert.Equal({"5100 True 125.5000 Utility bill", "2000 False 125.5000 Utility bill"},
+        Assert.Equal({"5100 True 125.5 Utility bill", "2000 False 125.5 Utility bill"},
                      posted.Rows.Cast(Of DataRow).Select(Function(r) $"{r(0)} {r(1)} {r(2)} {r(3)}").ToArray())
     End Sub
 

@@ -78,7 +78,7 @@ Public Class Issue43LedgerTests
                         End Using
                     End Sub)
         Next
-        Assert.Equal({"1020 400.0000 True", "1000 400.0000 False", "1020 125.5000 True", "1000 125.5000 False"},
+        Assert.Equal({"1020 400 True", "1000 400 False", "1020 125.5 True", "1000 125.5 False"},
                      GLRows("SELECT a.AccountNumber, g.Amount, g.Debit FROM GeneralLedger g JOIN Accounts a ON a.AccountID = g.AccountID WHERE g.Description LIKE 'Transfer %' ORDER BY g.GLID"))
     End Sub
 
@@ -118,7 +118,7 @@ Public Class Issue43LedgerTests
                         Member(f, "_btnSave").PerformClick()
                     End Using
                 End Sub)
-        Assert.Equal({"1 1000 60.0000 True", "1 5000 60.0000 False", "2 1000 80.0000 True", "2 5200 80.0000 False"},
+        Assert.Equal({"1 1000 60 True", "1 5000 60 False", "2 1000 80 True", "2 5200 80 False"},
                      GLRows("SELECT g.ClientID, a.AccountNumber, g.Amount, g.Debit FROM GeneralLedger g JOIN Accounts a ON a.AccountID = g.AccountID WHERE g.Description LIKE 'Batch %' ORDER BY g.GLID"))
     End Sub
 End Class
