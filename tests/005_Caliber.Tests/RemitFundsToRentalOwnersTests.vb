@@ -28,7 +28,8 @@ Public Class RemitFundsToRentalOwnersTests
                         Using f As New Caliber.frmRemitFundsForRentalOwners(), answerer As New Timer With {.Interval = 300, .Enabled = True}
                             AddHandler answerer.Tick, Sub()
                                                           For Each m In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToArray()
-                                                              m.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "OK")?.PerformClick()
+                                                              Dim ok = m.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "OK")
+                                                              If ok IsNot Nothing Then ok.PerformClick() Else m.Close()
                                                           Next
                                                       End Sub
                             f.Show()
