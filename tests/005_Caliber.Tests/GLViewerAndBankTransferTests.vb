@@ -63,7 +63,7 @@ Public Class GLViewerAndBankTransferTests
                         Member(f, "_btnTransfer").PerformClick()
                     End Using
                 End Sub)
-        Assert.Equal({"1020 125.5000 True", "1000 125.5000 False"},
+        Assert.Equal({"1020 125.5 True", "1000 125.5 False"},
                      GLRows("SELECT a.AccountNumber, g.Amount, g.Debit FROM GeneralLedger g JOIN Accounts a ON a.AccountID = g.AccountID WHERE g.Description LIKE 'Transfer %' ORDER BY g.GLID"))
     End Sub
 
