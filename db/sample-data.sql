@@ -226,7 +226,7 @@ WHERE RolePropertyName IN ('Manage Unit Contacts (limited)', 'Manage Unit Info (
 INSERT INTO Employees (EmployeeID, FirstName, LastName, Email, DivisionID, RoleID, Title, Phone) VALUES
   (1, 'Maria', 'Lopez', 'maria.lopez@example.com', 1, 1, 'Administrator', '555-0101'),
   (3, 'Daniel', 'Kim', 'daniel.kim@example.com', 1, 2, 'Community Manager', '555-0102');
-SELECT setval(pg_get_serial_sequence('employees', 'employeeid'), 3);
+DO $$ BEGIN PERFORM setval(pg_get_serial_sequence('employees', 'employeeid'), 3); END $$;
 INSERT INTO DivisionEmployeeAssignments (DivisionID, EmployeeID) VALUES (1, 1), (1, 3);
 INSERT INTO Logins (Username, Password, UserType, RefID) VALUES
   ('manager', 'VbcyS5ZHgvfcyhEZiYQ16g==', 0, 1),

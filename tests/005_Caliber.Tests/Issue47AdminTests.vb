@@ -140,7 +140,7 @@ Public Class Issue47AdminTests
         Dim alt As New Alerts.Alert With {.AlertDate = Now, .AlertText = "Pool closed Monday for repairs", .AlertEventType = AlmeVo.Enums.AlertEventTypes.ev_SystemMessage}
         Assert.True(engine.ProcessAlertNonThreaded(alt, False))
         Dim ds As New DataSet, er As String = ""
-        Dim p = {AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 2, "@UserID"), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Date, New Date(2000, 1, 1), "@LastAlertDate")}
+        Dim p = {AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 3, "@UserID"), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Date, New Date(2000, 1, 1), "@LastAlertDate")}
         Assert.True(mDB.Data.ExecuteSPFill("[GetNewUserAlerts]", p, "Alerts", ds, er), er)
         Assert.Contains(ds.Tables("Alerts").Rows.Cast(Of DataRow)(), Function(r) CInt(r("AlertID")) = alt.AlertID)
     End Sub
