@@ -1633,7 +1633,7 @@ Imports StaticObjects.Classes
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
         LetterHead = 7
         ' Names the 005 (Caliber) files use.
-        CustomField = 8
+        CustomField = EscrowDocuments ' the custom field codes the escrow documents ask for
         ' The names the notification processes form (005 frmMasterNotificationProcesses) uses.
         Violations_New = Violation
         Cancellation = 9

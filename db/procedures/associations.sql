@@ -1090,10 +1090,16 @@ RETURNS TABLE (NSFFee numeric) LANGUAGE sql STABLE AS $$
 $$;
 
 -- "EXEC LoadTemplates <usage>" -> the templates whose Usage mask holds that usage's bit (2^usage); -1: every template.
+-- Whole template rows: frmSelectTemplate makes a Template of each (the escrow run's choice of template).
+DROP FUNCTION IF EXISTS LoadTemplates(integer);
 CREATE OR REPLACE FUNCTION LoadTemplates(UsageType integer)
-RETURNS TABLE (TemplateID integer, Name varchar, UsageType integer, ClientID integer)
+RETURNS TABLE (TemplateID integer, Name varchar, UsageType integer, ClientID integer, Type integer, FileName text, Version timestamp,
+  UseAsStage boolean, DefaultFollowUpDays integer, DefaultAssessFine boolean, DefaultFineAmount numeric, AssignType integer, IsRTF boolean,
+  Usage integer, InMailMatrix boolean, CreatedBy integer, DateCreated timestamp, LastModified timestamp, ModifiedBy integer, FileExists boolean)
 LANGUAGE sql STABLE AS $$
-  SELECT t.TemplateID, t.Name, t.UsageType, t.ClientID FROM Templates t
+  SELECT t.TemplateID, t.Name, t.UsageType, t.ClientID, t.Type, t.FileName, t.Version, t.UseAsStage, t.DefaultFollowUpDays, t.DefaultAssessFine,
+    t.DefaultFineAmount, t.AssignType, t.IsRTF, t.Usage, t.InMailMatrix, t.CreatedBy, t.DateCreated, t.LastModified, t.ModifiedBy, t.DocBLOB IS NOT NULL
+  FROM Templates t
   WHERE NOT t.IsDeleted AND CASE WHEN $1 IS NULL OR $1 < 0 THEN true WHEN t.Usage IS NULL THEN t.UsageType = $1 ELSE t.Usage & (1 << $1) <> 0 END
   ORDER BY t.Name
 $$;
