@@ -177,7 +177,7 @@ Public Class Issue31ShellTests
                     Using closer As Timer = CloseDialogsAsTheyCome(), f As New Caliber.frmUsers()
                         f.LoadForm()
                         f.Show()
-                        Assert.Equal({"Hill, Grace", "Lopez, Maria"}, Users(f))
+                        Assert.Equal({"Hill, Grace", "Kim, Daniel", "Lopez, Maria"}, Users(f))
                         Invoke(f, "tsbNew_ItemClick", Nothing, Nothing)
                         Member(f, "txtFirstName").Text = "Paul"
                         Member(f, "txtLastName").Text = "Young"
@@ -247,8 +247,8 @@ Public Class Issue31ShellTests
                     Using tv As New Caliber.frmDXMainTreeView()
                         Dim load = Function(ach As AlmeVo.Enums.ACHFilterOptions) CType(GetType(Caliber.frmDXMainTreeView).GetMethod("LoadEmailAlertRecipients", Any).Invoke(tv,
                             {New ArrayList, New ArrayList, True, False, False, True, True, 0, "", True, False, False, 30, ach, "", False}), List(Of EmailLibrary.Classes.EmailAlertRecipient))
-                        Assert.Equal({"James Carter", "Ana Silva", "Tom Baker", "Greenway Landscaping", "Linda Park"}, load(AlmeVo.Enums.ACHFilterOptions.All).Select(Function(r) r.DisplayName).ToArray())
-                        Assert.Equal({"Ana Silva", "Tom Baker", "Greenway Landscaping", "Linda Park"}, load(AlmeVo.Enums.ACHFilterOptions.ACHOnly).Select(Function(r) r.DisplayName).ToArray())
+                        Assert.Equal({"James Carter", "Ana Silva", "Tom Baker", "Bright Spark Electric", "Greenway Landscaping", "Linda Park"}, load(AlmeVo.Enums.ACHFilterOptions.All).Select(Function(r) r.DisplayName).ToArray())
+                        Assert.Equal({"Ana Silva", "Tom Baker", "Bright Spark Electric", "Greenway Landscaping", "Linda Park"}, load(AlmeVo.Enums.ACHFilterOptions.ACHOnly).Select(Function(r) r.DisplayName).ToArray())
                     End Using
                 End Sub)
     End Sub
