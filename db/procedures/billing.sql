@@ -1286,9 +1286,10 @@ RETURNS TABLE (SourceID integer, UnitID integer, UnitAccountID integer, UnitAcco
   BillableSQFT integer, BillingValue numeric, RentalAmount numeric)
 LANGUAGE sql STABLE AS $$
   SELECT t.*, r.id, r.itemtype, r.tacct, r.pcode, COALESCE(u.BillableSQFT, 0), COALESCE(u.BillingValue, 0), COALESCE(u.RentalAmount, 0)
-  FROM unnest($1, $2, $3, $4, $5, $6, $7) AS r(id, itemtype, tacct, pdate, pcode, amount, client)
+  FROM unnest($1, $2, $3, $4, $5, $6, $7) WITH ORDINALITY AS r(id, itemtype, tacct, pdate, pcode, amount, client, n)
   CROSS JOIN LATERAL LoadBillingRecordTransactionItems(r.id, r.itemtype, r.tacct, r.pdate, r.pcode, r.amount, r.client) t
   LEFT JOIN Units u ON u.UnitID = t.UnitID
+  ORDER BY r.n, t.UnitNumber, t.UnitID
 $$;
 
 -- "[GetBillingExceptionsByClientBulk]" (@ClientIDs) -> "Exceptions": GetBillingExceptionsByClient of each client, with its ClientID.
