@@ -165,7 +165,7 @@ Public Class Issue31WorkQueueTests
         Sta.Run(Sub()
                     Using f As New frmProblem() With {.Client = client}
                         f.Show()
-                        Assert.Equal({"Greenway Landscaping"}, client.Vendors.Cast(Of ClientVendor).Select(Function(v) v.CompanyName).ToArray())
+                        Assert.Equal({"Bright Spark Electric", "Greenway Landscaping"}, client.Vendors.Cast(Of ClientVendor).Select(Function(v) v.CompanyName).ToArray())
                     End Using
                 End Sub)
     End Sub
