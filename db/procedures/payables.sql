@@ -1497,11 +1497,12 @@ CREATE VIEW APCDTransferRow AS SELECT p.*, false AS CombinePayments FROM ap_paym
 CREATE OR REPLACE FUNCTION LoadPendingCDTransactions() RETURNS SETOF APCDTransferRow
 LANGUAGE plpgsql STABLE AS $$
 DECLARE r APCDTransferRow;
+  owed integer := (SELECT a.AccountID FROM Accounts a WHERE a.ClientID = -1 AND a.AccountTypeID = 2 AND NOT coalesce(a.IsDeleted, false)
+                   ORDER BY a.AccountNumber, a.AccountID LIMIT 1);
 BEGIN
   FOR r IN SELECT p.*, coalesce(v.CombinePayments, false) FROM cd_pendingpayments() p LEFT JOIN Vendors v ON p.PayeeType = 14 AND v.VendorID = p.PayeeID
     ORDER BY p.ClientID, p.PayeeID, p.PayeeType, p.PaymentDate, p.PaymentID LOOP
-    r.AccountID := (SELECT a.AccountID FROM Accounts a WHERE a.ClientID = -1 AND a.AccountTypeID = 2 AND NOT coalesce(a.IsDeleted, false)
-                    ORDER BY a.AccountNumber, a.AccountID LIMIT 1);
+    r.AccountID := owed;
     RETURN NEXT r;
   END LOOP;
 END $$;

@@ -376,7 +376,7 @@ CREATE OR REPLACE FUNCTION LoadAdvSearchData_Groups(UserID integer)
 RETURNS TABLE (GroupID integer, ClientID integer, GroupName varchar, GroupCode varchar, ClientName varchar, LegalName varchar)
 LANGUAGE sql STABLE AS $$
   SELECT g.GroupID, g.ClientID, g.GroupName, g.GroupCode, c.ClientName, c.LegalName
-  FROM Groups g JOIN Clients c ON c.ClientID = g.ClientID AND NOT c.IsDeleted AND c.MainModule = 0 AND (c.IsTrainingClient OR (c.Active <> '' AND NOT c.InActive))
+  FROM Groups g JOIN LoadAdvSearchData_Clients($1) c ON c.ClientID = g.ClientID
   WHERE NOT g.IsDeleted ORDER BY c.ClientName, g.GroupName
 $$;
 

@@ -134,8 +134,9 @@ namespace TaskAgentStandIn
 
         private void Keep()
         {
-            if (file != null) File.WriteAllText(file, new JArray(jobs).ToString(Formatting.Indented));
-            if (file != null) File.WriteAllText(CredentialsFile, new JArray(credentials).ToString(Formatting.Indented));
+            if (file == null) return;
+            File.WriteAllText(file, new JArray(jobs).ToString(Formatting.Indented));
+            File.WriteAllText(CredentialsFile, new JArray(credentials).ToString(Formatting.Indented));
         }
 
         private string CredentialsFile => Path.Combine(Path.GetDirectoryName(Path.GetFullPath(file)), "taskagent-credentials.json");
