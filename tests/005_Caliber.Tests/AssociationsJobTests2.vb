@@ -62,10 +62,10 @@ Public Class AssociationsJobTests2
                              End Function
             first = nextNumber()
             Assert.Matches("^WCH-[0-9]{4}$", first)
-            Exec("INSERT INTO UnitAccounts (ClientID, UnitID, GroupID, AccountNumber, AccountType, StartDate, IsCurrent) VALUES (1, 1, 1, '" & first & "', 0, '2026-02-01', false)")
+            mDB.Read("INSERT INTO UnitAccounts (ClientID, UnitID, GroupID, AccountNumber, AccountType, StartDate, IsCurrent) VALUES (1, 1, 1, ?, 0, '2026-02-01', false)", first)
             Assert.Equal("WCH-" & (CInt(first.Substring(4)) + 1).ToString("0000"), nextNumber())
         Finally
-            Exec("DELETE FROM UnitAccounts WHERE ClientID = 1 AND AccountNumber = '" & first & "' AND NOT IsCurrent; UPDATE Clients SET AccountNumberSetting = 0, AccountNumberUseDelimiter = false, AccountNumberMinLength = 0 WHERE ClientID = 1")
+            mDB.Read("DELETE FROM UnitAccounts WHERE ClientID = 1 AND AccountNumber = ? AND NOT IsCurrent; UPDATE Clients SET AccountNumberSetting = 0, AccountNumberUseDelimiter = false, AccountNumberMinLength = 0 WHERE ClientID = 1", first)
         End Try
     End Sub
 

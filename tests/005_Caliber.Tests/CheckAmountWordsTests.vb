@@ -31,13 +31,10 @@ Public Class CheckAmountWordsTests
                                                       m.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "OK")?.PerformClick()
                                                   Next
                                               End Sub
-                    Dim d As CaliberData.Data = mDB.Data, loaded As New DataSet, er As String = ""
+                    Dim d As CaliberData.Data = mDB.Data
                     Dim id = mDB.Read("SELECT PaymentID FROM Payments WHERE CheckNumber = ? AND ClientID = ?", "2001", 2).Rows(0)(0)
-                    Assert.True(d.SelectFill("EXEC LoadPayment " & id, "P", loaded, er), er)
-                    Dim p As New APClasses.Payment(loaded.Tables("P").Rows(0), d.ConnectionString, d.URL, d.ConnectionType, 1)
-                    Dim linked As New DataSet
-                    Assert.True(d.SelectFill("EXEC LoadInvoicesLinkedToPayment " & p.PaymentID, "Inv", linked, er), er)
-                    p.Invoices.Add(New APClasses.Invoice(linked.Tables("Inv").Rows(0), d.ConnectionString, d.URL, d.ConnectionType, 1))
+                    Dim p As New APClasses.Payment(mDB.Read("EXEC LoadPayment ?", id).Rows(0), d.ConnectionString, d.URL, d.ConnectionType, 1)
+                    p.Invoices.Add(New APClasses.Invoice(mDB.Read("EXEC LoadInvoicesLinkedToPayment ?", p.PaymentID).Rows(0), d.ConnectionString, d.URL, d.ConnectionType, 1))
                     Dim client As New APClasses.ClientAccountCollection(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.ClientID = p.ClientID, .APBasis = p.APBasis}
                     Dim account As New APClasses.AccountPaymentCollection(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.ClientID = p.ClientID, .AccountID1 = p.PaymentGLAccountID1}
                     Dim printer As New APClasses.CheckPrinting(False, False, d.ConnectionString, d.URL, d.ConnectionType, 1)

@@ -19,10 +19,8 @@ Public Class IndirectCallJobTests
         SharedObjects.Globals.CCSettings = New SharedObjects.ClientClosingSettings
     End Sub
 
-    Private Function Scalar(sql As String) As Integer
-        Dim v As Integer = 0, er As String = ""
-        Assert.True(mDB.Data.SelectScalarInteger(sql, v, er), er)
-        Return v
+    Private Function Scalar(sql As String, ParamArray values As Object()) As Integer
+        Return CInt(mDB.Read(sql, values).Rows(0)(0))
     End Function
 
     ' frmGroupLockboxSettings (New): a setting saved for the group (the payment code, all transaction
@@ -59,13 +57,13 @@ Public Class IndirectCallJobTests
         Dim invoiceID As Integer = Scalar("SELECT InvoiceID FROM Invoices WHERE InvoiceNumber = 'BSE-2001'")
         Dim chargeID As Integer = Scalar("INSERT INTO ARTransactions (ClientID, UnitAccountID, TAcctID, PostingCodeID, PostingDate, Amount, Description, " &
                                          "Source, RefundInvoiceID, CCID, DebitAccountID, CreditAccountID, CreatedBy) VALUES (1, -2, 1, 1, '2026-01-12', 275, " &
-                                         "'Management fee', 10, " & invoiceID & ", 1, 3, 6, 1) RETURNING ARTransactionID")
+                                         "'Management fee', 10, ?, 1, 3, 6, 1) RETURNING ARTransactionID", invoiceID)
 
         Dim mcb As New MCBClasses.MCBArTransaction(mDB.Data, 1, SharedObjects.Globals.gUsr)
         mcb.ReverseMCBEntriesFromInvoiceId(invoiceID, #2/1/2026#, 0, Nothing, "Invoice voided")
 
-        Assert.Equal(1, Scalar("SELECT count(*) FROM ARTransactions WHERE ARTransactionID = " & chargeID & " AND Reversed"))
-        Assert.Equal(1, Scalar("SELECT count(*) FROM ARTransactions WHERE ReversalID = " & chargeID & " AND Amount = -275 AND PostingDate = '2026-02-01' AND UnitAccountID = -2"))
+        Assert.Equal(1, Scalar("SELECT count(*) FROM ARTransactions WHERE ARTransactionID = ? AND Reversed", chargeID))
+        Assert.Equal(1, Scalar("SELECT count(*) FROM ARTransactions WHERE ReversalID = ? AND Amount = -275 AND PostingDate = '2026-02-01' AND UnitAccountID = -2", chargeID))
     End Sub
 
     ' frmVendorCredits: a vendor credit applied to an invoice line is the line's credit application,
@@ -79,7 +77,7 @@ Public Class IndirectCallJobTests
         Assert.True(memo.Save(er), er)
         Dim lineID As Integer = Scalar("SELECT min(l.LineItemID) FROM InvoiceLineItems l JOIN Invoices i ON i.InvoiceID = l.InvoiceID WHERE i.InvoiceNumber = 'GL-1001'")
         Dim app As New APClasses.VendorCreditApplication(d.ConnectionString, d.URL, d.ConnectionType, 1) With {
-            .CreditMemoID = memo.ID, .InvoiceID = Scalar("SELECT InvoiceID FROM InvoiceLineItems WHERE LineItemID = " & lineID), .LineItemID = lineID, .AppliedAmount = 40D}
+            .CreditMemoID = memo.ID, .InvoiceID = Scalar("SELECT InvoiceID FROM InvoiceLineItems WHERE LineItemID = ?", lineID), .LineItemID = lineID, .AppliedAmount = 40D}
         Assert.True(app.Save(er), er)
 
         Dim line As New APClasses.InvoiceLineItem(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.LineItemID = lineID}
@@ -98,7 +96,7 @@ Public Class IndirectCallJobTests
         Dim helper As New Abstracts.General.ErrorHelperABS()
         Dim gl = loader.GetGLTransactionFromTransactionIDFull(transactionID, helper)
         Assert.False(helper.SomethingWrong, helper.Message)
-        Assert.Equal(Scalar("SELECT count(*) FROM GeneralLedger WHERE TransactionID = " & transactionID), gl.GLRecords.Count)
+        Assert.Equal(Scalar("SELECT count(*) FROM GeneralLedger WHERE TransactionID = ?", transactionID), gl.GLRecords.Count)
         Assert.All(gl.GLRecords, Sub(r) Assert.False(String.IsNullOrEmpty(r.Account.AccountNumber)))
         Assert.Equal(gl.GLRecords.Where(Function(r) r.Debit).Sum(Function(r) r.Amount), gl.GLRecords.Where(Function(r) Not r.Debit).Sum(Function(r) r.Amount))
     End Sub
