@@ -21,14 +21,6 @@ Public Class AdvancedSearchTests
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
     End Sub
 
-    Private Shared Function Field(Of T)(target As Object, name As String) As T
-        Dim f As FieldInfo = Nothing, ty As Type = target.GetType()
-        Do While f Is Nothing AndAlso ty IsNot Nothing
-            f = ty.GetField(name, Any Or BindingFlags.DeclaredOnly) : ty = ty.BaseType
-        Loop
-        Return CType(If(f IsNot Nothing, f.GetValue(target), target.GetType().GetProperty(name, Any).GetValue(target)), T)
-    End Function
-
     ' The main window's tree with the Advanced Search toolbox shown, for body.
     Private Shared Sub WithAdvancedSearch(body As Action(Of Caliber.frmDXMainTreeView, Caliber.frmSearchAdvanced))
         Caliber.Globals.fMain = New Caliber.frmMain()

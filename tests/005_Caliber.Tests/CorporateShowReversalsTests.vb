@@ -25,10 +25,6 @@ Public Class CorporateShowReversalsTests
         Caliber.Globals.gCore.LoadStubs()
     End Sub
 
-    Private Shared Function Member(Of T)(f As Object, name As String) As T
-        Return CType(f.GetType().GetProperty(name, Flags).GetValue(f), T)
-    End Function
-
     <Fact>
     Public Sub ShowReversals_WithAnInvoiceRowSelected_ShowsAllRows()
         Dim tacct As New Common_Objects.TransactionAccount With {.TAcctID = CInt(mDB.Read("SELECT TAcctID FROM TransactionAccounts WHERE SystemTAcctID = ?", "MGMTFEE").Rows(0)(0))}
@@ -57,13 +53,13 @@ Public Class CorporateShowReversalsTests
                     Using f As New Caliber.frmMCBTransactionAccount(3)
                         f.LoadForm(2, tacct, True)
                         f.GetType().GetMethod("LoadTransactionAccount_THREADED", Flags).Invoke(f, Nothing)
-                        Member(Of DevExpress.XtraBars.BarButtonItem)(f, "tsbNew").PerformClick()
+                        Field(Of DevExpress.XtraBars.BarButtonItem)(f, "tsbNew").PerformClick()
                         Dim shown = Function() CType(f.GetType().GetProperty("ARTCollection", Flags).GetValue(f), ArrayList).Cast(Of MCBClasses.MCBTransactions.IMcbTransaction)().ToList()
                         f.GetType().GetMethod("LoadTransactionAccount_THREADED", Flags).Invoke(f, Nothing)
-                        Dim view = Member(Of DevExpress.XtraGrid.Views.Grid.GridView)(f, "gvmain")
+                        Dim view = Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(f, "gvmain")
                         view.ClearSelection()
                         view.SelectRow(shown().FindIndex(Function(t) TypeOf t Is MCBClasses.MCBTransactions.McbArInvoiceTransaction))
-                        Dim button = Member(Of DevExpress.XtraBars.BarButtonItem)(f, "tsbShowReversals")
+                        Dim button = Field(Of DevExpress.XtraBars.BarButtonItem)(f, "tsbShowReversals")
                         button.PerformClick()
                         down = button.Down
                         types.AddRange(shown().Select(Function(t) t.TransactionType.ToString()))

@@ -21,11 +21,6 @@ Public Class HomeownerAchJobTests
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
     End Sub
 
-    Private Shared Function Field(Of T)(o As Object, name As String) As T
-        Dim f = o.GetType().GetField(name, Any)
-        Return CType(If(f IsNot Nothing, f.GetValue(o), o.GetType().GetField("_" & name, Any).GetValue(o)), T)
-    End Function
-
     ' The NACHA file debits the two ticked homes, each from its own bank account (the numbers the ACH Definitions form
     ' stored), and no account of another association.
     <Fact>
@@ -64,7 +59,7 @@ Public Class HomeownerAchJobTests
                                                         End If
                                                     Next
                                                 End Sub
-                        uc.GetType().GetMethod("btnChange_Click", Any).Invoke(uc, {Nothing, EventArgs.Empty})
+                        Click(uc, "btnChange")
                         main.GenerateACHFileToolStripMenuItem1.PerformClick()
                         Sta.WaitFor(Function() IO.File.Exists(file) AndAlso Not Field(Of System.ComponentModel.BackgroundWorker)(main, "bwACH").IsBusy)
                     End Using

@@ -21,18 +21,6 @@ Public Class SearchKindsTests
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
     End Sub
 
-    Private Shared Function Member(owner As Object, name As String) As Object
-        Dim t As Type = owner.GetType()
-        Do Until t Is Nothing
-            Dim f As FieldInfo = t.GetField(name, Any Or BindingFlags.DeclaredOnly)
-            If f IsNot Nothing Then Return f.GetValue(owner)
-            Dim p As PropertyInfo = t.GetProperty(name, Any Or BindingFlags.DeclaredOnly)
-            If p IsNot Nothing Then Return p.GetValue(owner)
-            t = t.BaseType
-        Loop
-        Throw New MissingFieldException(owner.GetType().Name, name)
-    End Function
-
     ' Picks the kind, types the text and clicks Search; gives back the rows of the results window (their cells' texts).
     Private Function Search(kind As String, text As String) As String()()
         Dim rows As String()() = Nothing, er As String = ""
@@ -97,10 +85,8 @@ Public Class SearchKindsTests
     <Fact>
     Public Sub EmailAddress_FindsTheAddressesSavedWithTheContacts()
         For Each account In {1, 2}
-            Dim ds As New DataSet, er As String = ""
-            Assert.True(mDB.Data.SelectFill("EXEC LoadUnitAccountContacts " & account, "Con", ds, er), er)
             Dim cp As New CaliberData.ConnectionParameters(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, SharedObjects.Globals.gUsr)
-            Dim con As New CommonClasses.Contact(cp, ds.Tables("Con").Rows(0))
+            Dim con As New CommonClasses.Contact(cp, mDB.Read("EXEC LoadUnitAccountContacts ?", account).Rows(0))
             Dim address As String = con.DisplayName.ToLower().Replace(" ", ".") & "@example.org"
             Sta.Run(Sub()
                         Using f As New Caliber.frmContact(1), answer As New Timer With {.Interval = 200, .Enabled = True}
