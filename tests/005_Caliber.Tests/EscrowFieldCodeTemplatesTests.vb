@@ -13,16 +13,22 @@ Public Class EscrowFieldCodeTemplatesTests
         Caliber.Globals.DT = mDB.Data
         Common_Objects.Globals.DT = mDB.Data
         SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "Welcome1")
+        Dim er As String = ""
+        Assert.True(mDB.Data.Login(er), er)
+        Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
         Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
+        Caliber.Globals.gUserSettingsPath = StaticObjects.Classes.UnifiedUserSettingsPath.gUnifiedUserSettingsPath
+        IO.Directory.CreateDirectory(Caliber.Globals.gUserSettingsPath & "Templates")
     End Sub
 
     <Fact>
     Public Sub NewFieldCode_ListsTheEscrowTemplates_AndIsLinkedToTheOneTicked()
-        Dim escrow As New Common_Objects.Template(SharedObjects.Globals.gUsr) With {.Name = "Escrow transfer letter", .Usage = 64}
-        Dim er As String = ""
-        Assert.True(escrow.Save(er), er)
         Dim listed As New List(Of String)
         Sta.Run(Sub()
+                    Using t As New Caliber.frmTemplatesCE()
+                        t.Show()
+                        Assert.True(NewTemplateUsageTests.NewTemplate(t, "Escrow transfer letter", "Escrow Document"))
+                    End Using
                     Using f As New Caliber.frmCustomFieldCodeEntry()
                         f.Show()
                         Dim templates = CType(f.Controls.Find("clstTemplates", True)(0), DevExpress.XtraEditors.CheckedListBoxControl)
@@ -37,7 +43,8 @@ Public Class EscrowFieldCodeTemplatesTests
                 End Sub)
         Assert.Equal({"Escrow transfer letter"}, listed.ToArray())
         ' The escrow run's own query (Owner Accounts > Escrow Documents) for the codes of the chosen template.
-        Dim asked = mDB.Read("SELECT DISTINCT c.Code FROM CustomFieldCodes c INNER JOIN LinkCustomFieldCodeToTemplate l ON c.FieldCodeID = l.CFCID WHERE NOT c.IsDeleted AND l.TemplateID = ?", escrow.TemplateID)
+        Dim asked = mDB.Read("SELECT DISTINCT c.Code FROM CustomFieldCodes c INNER JOIN LinkCustomFieldCodeToTemplate l ON c.FieldCodeID = l.CFCID WHERE NOT c.IsDeleted AND l.TemplateID = ?",
+                             mDB.Read("SELECT TemplateID FROM Templates WHERE Name = ?", "Escrow transfer letter").Rows(0)(0))
         Assert.Equal({"TransferFee"}, asked.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray())
     End Sub
 End Class

@@ -21,30 +21,28 @@ Public Class MaintenanceBulkPrintTests
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
         Caliber.Globals.gCore.LoadStubs()
         Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
+        Caliber.Globals.gUserSettingsPath = IO.Path.Combine(IO.Path.GetTempPath(), "bulkprint-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
+        IO.Directory.CreateDirectory(Caliber.Globals.gUserSettingsPath & "Templates")
+        AlmeVo.Globals.gUserSettingsPath = Caliber.Globals.gUserSettingsPath ' the viewer's own settings (its filters) start unsaved
     End Sub
 
-    Private Shared Function Member(o As Object, name As String) As Object
-        Dim p = o.GetType().GetProperty(name, Any)
-        Return If(p IsNot Nothing, p.GetValue(o), o.GetType().GetField(name, Any).GetValue(o))
-    End Function
-
-    ' Saves as the Save button does; a message box the save asks is answered with its default button.
+    ' Clicks Save; a message box the save asks is answered with its default button.
     Private Shared Sub Save(f As Caliber.frmProblem)
         Using answerer As New Timer With {.Interval = 300, .Enabled = True}
             AddHandler answerer.Tick, Sub() Array.ForEach(Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Modal AndAlso d.AcceptButton IsNot Nothing).ToArray(), Sub(d) d.AcceptButton.PerformClick())
-            f.GetType().GetMethod("btnSave_Click", Any).Invoke(f, {Member(f, "btnSave"), EventArgs.Empty})
+            Click(f, "btnSave")
         End Using
     End Sub
 
     <Fact>
     Public Sub NewWorkOrdersWithTheirLetter_WaitToPrintIt()
-        ' The Welcome Letter used for work orders too, as the templates form saves its usages.
-        Dim er As String = ""
-        Dim letter As New Common_Objects.Template(mDB.Read("SELECT * FROM LoadTemplate(?)", 3).Rows(0), SharedObjects.Globals.gUsr)
-        letter.Usage = letter.Usage Or (1 << AlmeVo.Enums.TemplateUsageTypes.WorkOrder)
-        Assert.True(letter.Save(er), er)
-        Dim saved As New List(Of Integer)
+        Dim saved As New List(Of Integer), waiting As New List(Of String)
         Sta.Run(Sub()
+                    ' A work order letter, made with Templates > New.
+                    Using t As New Caliber.frmTemplatesCE()
+                        t.Show()
+                        Assert.True(NewTemplateUsageTests.NewTemplate(t, "Leak repair notice", "Work Order"))
+                    End Using
                     Caliber.Globals.fMain = New Caliber.frmMain()
                     GetType(Caliber.frmMain).GetProperty("mAdmin", Any).SetValue(Caliber.Globals.fMain, New Caliber.ucAdmin())
                     For Each home In {1, 2}
@@ -56,15 +54,25 @@ Public Class MaintenanceBulkPrintTests
                             Member(f, "cboCategories").Text = "Plumbing"
                             Member(f, "cboItems").Text = "Leaking pipe"
                             CType(Member(f, "chkPrint"), ControlsLib.TGCheckBox).Checked = True
-                            Assert.Equal("Welcome Letter", CType(Member(f, "cboTemplates"), Control).Text)
+                            Assert.Equal("Leak repair notice", CType(Member(f, "cboTemplates"), Control).Text)
                             Save(f)
                             saved.Add(CType(Member(f, "curProblem"), Common_Objects.MaintenanceProblem).ProblemID)
                         End Using
                     Next
+                    ' The maintenance viewer in Bulk Print mode: the rows it ticks to print, with their letter.
+                    Using tv As New Caliber.frmDXMainTreeView(), host As New Form(), v As New Caliber.frmDXMaintenanceViewer(), closer As New Timer With {.Interval = 300, .Enabled = True}
+                        AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Visible AndAlso d.Modal AndAlso TypeOf d IsNot Common_Objects.frmStatus).ToList().ForEach(Sub(d) d.Close())
+                        tv.uAdmin = New Caliber.ucAdmin() With {.fTV = tv}
+                        GetType(Caliber.frmMain).GetProperty("mAdmin", Any).SetValue(Caliber.Globals.fMain, tv.uAdmin)
+                        host.Controls.Add(v)
+                        host.Show()
+                        Click(v, "tsbReload")
+                        Click(v, "tsbBulkPrint")
+                        Dim gv = Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(v, "gvMain")
+                        waiting.AddRange(Enumerable.Range(0, gv.RowCount).Select(Function(i) gv.GetDataRow(i)).Where(Function(r) saved.Contains(CInt(r("ProblemID"))) AndAlso CBool(r("colPrint"))).Select(Function(r) CStr(r("TemplateName"))))
+                    End Using
                 End Sub)
-        For Each id In saved
-            Assert.Equal("Welcome Letter", CStr(mDB.Read("SELECT TemplateName FROM ProblemViewerRow WHERE ProblemID = ?", id).Rows(0)(0)))
-        Next
+        Assert.Equal({"Leak repair notice", "Leak repair notice"}, waiting)
     End Sub
 
     <Fact>

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
@@ -7,7 +6,6 @@ Imports Xunit
 Public Class NewTemplateUsageTests
     Implements IClassFixture(Of LocalDatabase)
 
-    Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
     Private ReadOnly mDB As LocalDatabase
 
     Public Sub New(db As LocalDatabase)
@@ -37,25 +35,29 @@ Public Class NewTemplateUsageTests
         Next
     End Sub
 
+    ' Templates > New on the tree's Violation Letters, its options answered (the name, one usage ticked): True when the
+    ' new template opens in the editor, whose letter is then saved.
+    Friend Shared Function NewTemplate(f As Caliber.frmTemplatesCE, name As String, usage As String) As Boolean
+        Using answerer As New Timer With {.Interval = 300, .Enabled = True}
+            AddHandler answerer.Tick, Sub() Answer(name, usage)
+            Dim tree = Field(Of ControlsLib.DJTreeView)(f, "tvMain")
+            tree.SelectedNode = tree.GetNodeList().Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().First(Function(n) CStr(n.GetValue(0)) = "Violation Letters")
+            Click(f, "tsbNewTemplate")
+            Dim editor = Application.OpenForms.Cast(Of Form)().SingleOrDefault(Function(x) x.Name = "frmViewEditDocument")
+            If editor Is Nothing Then Return False
+            CType(editor.Controls.Find("btnSaveLetter", True).Single(), Button).PerformClick()
+            Return True
+        End Using
+    End Function
+
     <Fact>
     Public Sub NewReportCoverSheet_ThenNewEscrowDocument_AreSavedAndOpenInTheEditor()
         Dim opened As New List(Of String)
         Sta.Run(Sub()
-                    Using f As New Caliber.frmTemplatesCE(), answerer As New Timer With {.Interval = 300, .Enabled = True}
-                        Dim current = {"", ""}
-                        AddHandler answerer.Tick, Sub() Answer(current(0), current(1))
+                    Using f As New Caliber.frmTemplatesCE()
                         f.Show()
                         For Each t In {({"Board cover sheet", "Report Cover Sheet"}), ({"Escrow transfer letter", "Escrow Document"})}
-                            current(0) = t(0) : current(1) = t(1)
-                            Dim tree = CType(f.GetType().GetField("tvMain", Any)?.GetValue(f), ControlsLib.DJTreeView)
-                            If tree Is Nothing Then tree = CType(f.GetType().GetProperty("tvMain", Any).GetValue(f), ControlsLib.DJTreeView)
-                            tree.SelectedNode = tree.GetNodeList().Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().First(Function(n) CStr(n.GetValue(0)) = "Violation Letters")
-                            CType(f.GetType().GetProperty("tsbNewTemplate", Any).GetValue(f), DevExpress.XtraBars.BarButtonItem).PerformClick()
-                            Dim editor = Application.OpenForms.Cast(Of Form)().SingleOrDefault(Function(x) x.Name = "frmViewEditDocument")
-                            If editor IsNot Nothing Then
-                                opened.Add(t(0))
-                                CType(editor.Controls.Find("btnSaveLetter", True).Single(), Button).PerformClick()
-                            End If
+                            If NewTemplate(f, t(0), t(1)) Then opened.Add(t(0))
                         Next
                     End Using
                 End Sub)
