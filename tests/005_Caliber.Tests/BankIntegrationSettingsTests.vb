@@ -53,7 +53,8 @@ Public Class BankIntegrationSettingsTests
 
     ' A Western Alliance bank (2) with its ELMENIA key keeps the key when its contact is changed and
     ' saved; a bank on an integration partner ("Other", stored 5) opens as Other with its partner
-    ' named.
+    ' named. The Master Bank List's partner choice offers public partners only: the sample's one
+    ' partner, the Task Agent (3), is internal, so the bank is put on it here.
     <Fact>
     Public Sub AllianceAndPartnerBanks_OpenAndSaveAsStored()
         Dim er As String = ""

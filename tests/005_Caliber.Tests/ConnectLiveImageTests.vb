@@ -31,7 +31,8 @@ Public Class ConnectLiveImageTests
                                            End Sub))
     End Sub
 
-    ' The payment (ledger entry GLTransactionID gl) with a lockbox document of the given type.
+    ' The payment (ledger entry GLTransactionID gl) with a lockbox document of the given type. The program only reads
+    ' this link (its ledgers, HasBankDocument): no form or job of it writes one, so it stands here as the data host keeps it.
     Private Function PaymentWithDocument(gl As Integer, docType As Integer) As Integer
         Dim id = CInt(mDB.Read("SELECT ARTransactionID FROM ARTransactions WHERE GLTransactionID = ?", gl).Rows(0)(0))
         mDB.Read("INSERT INTO LinkARTransactionToLockboxDocument (ARTransactionID, DocumentID, DocType) VALUES (?, 501, ?)", id, docType)
