@@ -1,7 +1,9 @@
 // Stand-in for Microsoft.Office.Interop.Word (continued): the window Word shows a document in. While the application
 // is Visible, its active document stands in a plain WinForms text window where the user types it (an RTF document is
 // read into it; any other is shown read-only). Closing the document with wdSaveChanges, or the user closing the
-// window, writes what was typed to the document's file as RTF, as Word saves an RTF document.
+// window, writes what was typed to the document's file as RTF, as Word saves an RTF document. The window is Word's, not
+// the program's: it opens at the screen's top right, clear of the program's dialogs, and a modal dialog of the program
+// leaves it enabled, so the user types into it while the program waits.
 using System.IO;
 using System.Windows.Forms;
 
@@ -40,7 +42,11 @@ namespace Microsoft.Office.Interop.Word
                 // Word is a program of its own: a click in its window gives it the keyboard, also while a window of the
                 // program stays in front of it (the View/Edit dialog).
                 editor.MouseDown += (o, e) => { window.Activate(); editor.Focus(); };
-                window = new DocumentWindow { Text = Application.Caption + " - " + Path.GetFileName(FullName), Width = 800, Height = 600 };
+                var screen = Screen.PrimaryScreen.WorkingArea;
+                window = new DocumentWindow { Text = Application.Caption + " - " + Path.GetFileName(FullName), Width = 800, Height = 600,
+                    StartPosition = FormStartPosition.Manual, Location = new System.Drawing.Point(screen.Right - 800, screen.Top) };
+                // A modal dialog of the program disables every other window of the process once it shows: Word's is enabled again.
+                window.EnabledChanged += (o, e) => { var w = (Form)o; if (!w.Enabled) w.BeginInvoke((System.Action)(() => w.Enabled = true)); };
                 window.Controls.Add(editor);
                 window.FormClosing += (o, e) => { if (e.CloseReason != CloseReason.UserClosing || window == null) return; Save(WdSaveOptions.wdSaveChanges); window = null; owner.Remove(this); };
             }
