@@ -579,14 +579,14 @@ LANGUAGE sql AS $$
 $$;
 
 -- Work orders: "EXEC GetMaintenancePrintInfo <ProblemID>" -> the maintenance problem with its vendor
--- (the work order's recipient, by mail) and association.
+-- (the work order's recipient, by mail), association, and home with its owner (the home's current account's first recipient).
 CREATE OR REPLACE FUNCTION GetMaintenancePrintInfo(ProblemID integer)
 RETURNS TABLE (ProblemID integer, WorkOrderNumber varchar, ProblemDate timestamp, ProblemDescription text, JobLocation varchar, DeadlineDate timestamp,
   Estimate numeric, RefType integer, RefID integer, LocX integer, LocY integer, VendorID integer, Vendor varchar, VendorCode varchar,
   VendorAddress1 varchar, VendorAddress2 varchar, VendorCity varchar, VendorState varchar, VendorZip varchar, VendorCountry varchar,
   VendorEmail varchar, VendorPhone varchar, DeliveryMethod integer, ClientID integer, ClientName varchar, ClientLegalName varchar, ClientCode varchar,
   ManagerName text, ManagerEmail varchar, UnitAddress1 varchar, UnitAddress2 varchar, UnitCity varchar, UnitState varchar, UnitZip varchar,
-  CurrentDate date)
+  CurrentDate date, OwnerName varchar, UnitAddress varchar)
 LANGUAGE sql STABLE AS $$
   SELECT m.ProblemID, m.WorkOrderNumber::varchar, m.ProblemDate, m.Description, m.JobLocation::varchar, m.DeadlineDate, m.Estimate, m.RefType, m.RefID,
     m.LocX, m.LocY, m.VendorID, COALESCE(NULLIF(v.CompanyName, ''), v.VendorName)::varchar, v.VendorCode::varchar, COALESCE(v.RemitAddress1, v.Address1)::varchar,
@@ -595,7 +595,9 @@ LANGUAGE sql STABLE AS $$
     CASE WHEN v.VendorID IS NULL THEN 0 ELSE 1 END,
     c.ClientID, c.ClientName::varchar, COALESCE(NULLIF(c.LegalName, ''), c.ClientName)::varchar, c.ClientCode::varchar,
     NULLIF(trim(COALESCE(e.FirstName, '') || ' ' || COALESCE(e.LastName, '')), ''), e.Email::varchar,
-    u.Address1::varchar, u.Address2::varchar, u.City::varchar, u.State::varchar, u.ZipCode::varchar, CURRENT_DATE
+    u.Address1::varchar, u.Address2::varchar, u.City::varchar, u.State::varchar, u.ZipCode::varchar, CURRENT_DATE,
+    (SELECT r.Recipient FROM UnitAccounts ua, rprt_letter_recipients(ua.UnitAccountID) r
+     WHERE ua.UnitID = u.UnitID AND NOT ua.IsDeleted ORDER BY ua.IsCurrent DESC, ua.UnitAccountID DESC LIMIT 1), u.Address1::varchar
   FROM MaintenanceProblems m
   LEFT JOIN Vendors v ON v.VendorID = m.VendorID
   LEFT JOIN Clients c ON c.ClientID = m.ClientID

@@ -4,7 +4,7 @@ Imports CaliberPrinting
 Imports Xunit
 
 ' The letters of the work queues as the print engine generates them from
-' the job items the violation form and the architectural processing hand it, on the sample book.
+' the job items the violation form, the architectural processing and the maintenance bulk print hand it, on the sample book.
 Public Class WorkQueueLetterTests
     Implements IClassFixture(Of LocalDatabase)
 
@@ -41,5 +41,15 @@ Public Class WorkQueueLetterTests
         Dim text = Generate(New Common_Objects.PrintLetterJobItem With {.JobItemType = ObjectTypes.ArcItem, .ID = request, .AsOfDate = Today, .Tag = New ArcClasses.ArcStep()}, "Architectural Review Letter")
         Assert.Contains("Dear Ana Silva,", text)
         Assert.Contains("your request for 14 Willow Ln", text)
+    End Sub
+
+    ' Bulk Print of WO-1001 (the lawn of 12 Willow Ln) with the Welcome Letter: the letter names the
+    ' home's owner and the home.
+    <Fact>
+    Public Sub AWorkOrderLetter_NamesTheOwnerAndTheHome()
+        Dim problem = CInt(mDB.Read("SELECT ProblemID FROM MaintenanceProblems WHERE WorkOrderNumber = ?", "WO-1001").Rows(0)(0))
+        Dim text = Generate(New Common_Objects.PrintLetterJobItem With {.JobItemType = ObjectTypes.Maintenance, .ID = problem, .ClientID = 1, .GroupID = 1}, "Welcome Letter")
+        Assert.Contains("Dear James Carter,", text)
+        Assert.Contains("Welcome to 12 Willow Ln and to Willow Creek HOA.", text)
     End Sub
 End Class
