@@ -93,10 +93,10 @@ Partial Public Class frmBatchViewer
             checkSpace = checkSpace - checkYAdj * 1.25
             stubSpace = stubSpace - checkYAdj * 1.25
             checkStubSpace = checkStubSpace - checkYAdj * 1.25
-            e.Graphics.DrawImage(bmpCheck, checkX, checkSpace)
+            e.Graphics.DrawImage(bmpCheck, checkX, checkSpace, bmpCheck.Width * 100.0F / bmpCheck.HorizontalResolution, bmpCheck.Height * 100.0F / bmpCheck.VerticalResolution)
             ' The stub bitmap is drawn twice, at both stub offsets.
-            e.Graphics.DrawImage(bmpStub, checkX, stubSpace)
-            e.Graphics.DrawImage(bmpStub, checkX, checkStubSpace)
+            e.Graphics.DrawImage(bmpStub, checkX, stubSpace, bmpStub.Width * 100.0F / bmpStub.HorizontalResolution, bmpStub.Height * 100.0F / bmpStub.VerticalResolution)
+            e.Graphics.DrawImage(bmpStub, checkX, checkStubSpace, bmpStub.Width * 100.0F / bmpStub.HorizontalResolution, bmpStub.Height * 100.0F / bmpStub.VerticalResolution)
             'End Change in Print area for TFS - 11613
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod, ex)

@@ -215,7 +215,7 @@ Public Class frmClient1096Preview2
             End If
         Next
         ' HasMorePages is never set, so each print job produces exactly one page.
-        If Not f1096 Is Nothing Then e.Graphics.DrawImage(f1096.kc, XPos, YPos)
+        If Not f1096 Is Nothing Then e.Graphics.DrawImage(f1096.kc, XPos, YPos, f1096.kc.Width * 100.0F / f1096.kc.HorizontalResolution, f1096.kc.Height * 100.0F / f1096.kc.VerticalResolution)
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.Click

@@ -131,7 +131,7 @@ Partial Public Class frmCouponLayout
         s = CInt(s - CDbl(nudUpDown.Value) * 1.25)
         s2 = CInt(s2 - CDbl(nudUpDown.Value) * 1.25)
 
-        e.Graphics.DrawImage(bmpCoupon, x, y)
+        e.Graphics.DrawImage(bmpCoupon, x, y, bmpCoupon.Width * 100.0F / bmpCoupon.HorizontalResolution, bmpCoupon.Height * 100.0F / bmpCoupon.VerticalResolution)
 
     End Sub
 

@@ -646,10 +646,10 @@ Public Class frmPayment
         StubX -= AdjUpDown * 1.25
         StubY -= AdjUpDown * 1.25
 
-        e.Graphics.DrawImage(bmpCheck, CheckX, CheckY)
+        e.Graphics.DrawImage(bmpCheck, CheckX, CheckY, bmpCheck.Width * 100.0F / bmpCheck.HorizontalResolution, bmpCheck.Height * 100.0F / bmpCheck.VerticalResolution)
         ' StubX is used here as the vertical position of the first stub.
-        e.Graphics.DrawImage(bmpStub, CheckX, StubX)
-        e.Graphics.DrawImage(bmpStub, CheckX, StubY)
+        e.Graphics.DrawImage(bmpStub, CheckX, StubX, bmpStub.Width * 100.0F / bmpStub.HorizontalResolution, bmpStub.Height * 100.0F / bmpStub.VerticalResolution)
+        e.Graphics.DrawImage(bmpStub, CheckX, StubY, bmpStub.Width * 100.0F / bmpStub.HorizontalResolution, bmpStub.Height * 100.0F / bmpStub.VerticalResolution)
 
 
     End Sub

@@ -630,9 +630,9 @@ Public Class frmViewPayment
         yCheck1 = CInt(yCheck1 - (adjAdjUpDown * 1.25))
         yStub11 = CInt(yStub11 - (adjAdjUpDown * 1.25))
 
-        e.Graphics.DrawImage(img, x, yCheck)
-        e.Graphics.DrawImage(stubImg, x, yCheck1)
-        e.Graphics.DrawImage(stubImg, x, yStub11)
+        e.Graphics.DrawImage(img, x, yCheck, img.Width * 100.0F / img.HorizontalResolution, img.Height * 100.0F / img.VerticalResolution)
+        e.Graphics.DrawImage(stubImg, x, yCheck1, stubImg.Width * 100.0F / stubImg.HorizontalResolution, stubImg.Height * 100.0F / stubImg.VerticalResolution)
+        e.Graphics.DrawImage(stubImg, x, yStub11, stubImg.Width * 100.0F / stubImg.HorizontalResolution, stubImg.Height * 100.0F / stubImg.VerticalResolution)
 
 
     End Sub

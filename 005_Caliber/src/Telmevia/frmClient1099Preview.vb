@@ -360,7 +360,7 @@ Public Class frmClient1099Preview
             For Each ele As Form1099 In mARPrintableItems
                 If Not ele.Printed Then
 
-                    e.Graphics.DrawImage(ele.kd, iXOffset, iYOffset)
+                    e.Graphics.DrawImage(ele.kd, iXOffset, iYOffset, ele.kd.Width * 100.0F / ele.kd.HorizontalResolution, ele.kd.Height * 100.0F / ele.kd.VerticalResolution)
                     ' The image is disposed right after drawing, so an item can be drawn only
                     ' once. Printed must be set together with it.
                     ele.kd.Dispose()
