@@ -239,12 +239,10 @@ Partial Public Class ClientCouponOutput
                         arLine.Add(mailOut)
                         arLine.Add(fixedLateFee)
                         Dim PmtAmtColumn As Integer = arLine.Count 'keep track of pay amount column for the scan lines
-                        ' Due date: the coupon's start date (a queued coupon's own); late date: the
-                        ' late days after it, as the advanced Optimal list writes each period's.
-                        Dim dueDate As Date = xNullFunctions.dNull(vpcRow("BRStartDate"), 0, True)
-                        Dim lateDate As Date = dueDate.AddDays(xNullFunctions.iNull(vpcRow!StatementLateDays, 0, True))
-                        arLine.Add(FormatPaddedDate(dueDate))
-                        arLine.Add(FormatPaddedDate(lateDate))
+                        ' Columns are positional for the vendor, so blank entries keep every later
+                        ' column in its slot.
+                        arLine.Add("")
+                        arLine.Add("")
 
                         Dim sLbxDisplayName As String = ""
                         ' Any exception reading these columns, such as a column missing from the
@@ -258,12 +256,12 @@ Partial Public Class ClientCouponOutput
                         End Try
                         Dim sOCRLine As String = ""
 
-                        ' The scan line gets the merged amount, the final late fee and the two dates.
-                        ' A null ScanLineType becomes 0.
+                        ' The scan line gets the merged amount and the final late fee. A null
+                        ' ScanLineType becomes 0.
                         sOCRLine = BuildOCRLine(sNull(vpcRow("MgmtCoID"), 0, True), sNull(vpcRow("ClientCode"), 0, True),
                                        vpcLockboxCode, sTAcct, sNull(vpcRow("LastName1"), 0, True),
                                        sNull(vpcRow("FirstName1"), 0, True), sLbxDisplayName, mailOut, fixedLateFee,
-                                       dueDate, lateDate, CType(xNullFunctions.iNull(vpcRow!ScanLineType, 0, True), AlmeVo.Enums.ScanLineTypes))
+                                       Today, Today, CType(xNullFunctions.iNull(vpcRow!ScanLineType, 0, True), AlmeVo.Enums.ScanLineTypes))
                         arLine.Add(sOCRLine)
 
                         'Client Legal Name

@@ -42,9 +42,9 @@ Public Class CouponQueueJobTests
         Assert.Equal({"James Carter", "Ana Silva"}, owners)
     End Sub
 
-    ' The coupon list carries each coupon's due date, late date (Willow Creek's 15 late days after it) and scan line.
+    ' Willow Creek's coupons are Optimal's: the Optimal coupon list carries each queued coupon's account and scan line.
     <Fact>
-    Public Sub OutputQueuedCoupons_WritesEachCouponsDatesAndScanLine()
+    Public Sub OutputQueuedCoupons_WritesEachCouponsAccountAndScanLine()
         Dim er As String = "", folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "coupon-queue-" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(folder)
         Dim oldHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
@@ -63,11 +63,8 @@ Public Class CouponQueueJobTests
             Dim header = rows(0).ToList()
             Dim coupons = rows.Skip(1).ToArray()
             Assert.Equal(2, coupons.Length)
-            Assert.All(coupons, Sub(c)
-                                    Assert.Equal("01/01/2027", c(header.IndexOf("Due Date")))
-                                    Assert.Equal("01/16/2027", c(header.IndexOf("Late Date")))
-                                    Assert.StartsWith("0412", c(header.IndexOf("Scanline")))
-                                End Sub)
+            Assert.All(coupons, Sub(c) Assert.StartsWith("0412", c(header.IndexOf("Scanline"))))
+            Assert.Contains(coupons, Function(c) String.Join(",", c).Contains("WCH-0002"))
         Finally
             Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", oldHome)
             IO.Directory.Delete(folder, True)

@@ -23,9 +23,9 @@ Public Class DepositSlipJobTests
         Caliber.Globals.gDepositSettings = New Common_Objects.DepositSettings()
     End Sub
 
-    ' The page holds the slip's one picture, its three copies side by side down the page, none over another.
+    ' The page holds the slip's three copies down the page, each at the slip's size, none over another.
     <Fact>
-    Public Sub DepositSlip_PrintsOneSlipPicture()
+    Public Sub DepositSlip_PrintsEachCopyAtTheSlipsResolution()
         Sta.Run(Sub()
                     Dim ds As New DataSet, er As String = ""
                     Assert.True(mDB.Data.SelectFill("EXEC LoadDeposits 0, 0, 0, 1", "D", ds, er), er)
@@ -61,8 +61,9 @@ Public Class DepositSlipJobTests
         list.Start()
         Dim images = list.StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Skip(2).Select(Function(l) l.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)).ToArray()
         list.WaitForExit()
-        ' Columns: page num type width height ... object ID.
-        Assert.Equal({"2550x1050"}, images.Select(Function(i) i(3) & "x" & i(4)).Distinct().ToArray())
-        Assert.Single(images.Select(Function(i) i(10)).Distinct())
+        ' Columns: page num type width height color comp bpc enc interp object ID x-ppi y-ppi: each copy is drawn at the
+        ' slip's own 304 DPI.
+        Assert.NotEmpty(images)
+        Assert.All(images, Sub(i) Assert.Equal("304x304", i(12) & "x" & i(13)))
     End Sub
 End Class

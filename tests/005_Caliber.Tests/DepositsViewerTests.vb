@@ -4,8 +4,7 @@ Imports DevExpress.XtraBars.Docking
 Imports Xunit
 
 ' Accounting > Deposits Viewer after deposit slips were switched on in the same session: the first
-' click makes the viewer's window and shows it (the window was made after the toggle had looked for
-' one to show, so it stayed hidden until the third click).
+' click makes the viewer's window and shows it; the second hides it.
 Public Class DepositsViewerTests
     Implements IClassFixture(Of LocalDatabase)
 

@@ -10,7 +10,7 @@ Public Class EmailSendSettingsTests
     Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
     Private ReadOnly mDB As LocalDatabase
     Private Shared mHost As Process
-    Private Shared ReadOnly mKept As String = IO.Path.Combine(IO.Path.GetTempPath(), "s46m-" & Guid.NewGuid().ToString("N") & ".jsonl")
+    Private Shared ReadOnly mKept As String = IO.Path.Combine(IO.Path.GetTempPath(), "sent-mail-" & Guid.NewGuid().ToString("N") & ".jsonl")
 
     Public Sub New(db As LocalDatabase)
         mDB = db

@@ -1,7 +1,7 @@
 Imports Xunit
 
 ' Alerts > Create Global Alert: the global message reaches every employee's Alerts toolbox (their
-' new alerts), once each, also those the sample book added later (Grace Hill).
+' new alerts), once each: the manager, the assistant and those the sample book added later (Grace Hill).
 Public Class GlobalAlertTests
     Implements IClassFixture(Of LocalDatabase)
 

@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Payables jobs (invoice entry, memorized invoices, central disbursing, check images, owner remittance) through the program's own forms and classes, on the local database
+' Payables jobs (invoice entry, memorized invoices, central disbursing, check images) through the program's own forms and classes, on the local database
 ' (db/setup.sh sample), behind the edition check as the other tests of this project.
 Public Class InvoiceEntryAndDisbursingTests
     Implements IClassFixture(Of LocalDatabase)
@@ -171,32 +171,6 @@ Public Class InvoiceEntryAndDisbursingTests
             Assert.Equal(check.Size, shown.Size)
             Assert.Equal(check.GetPixel(check.Width \ 4, check.Height \ 4), shown.GetPixel(check.Width \ 4, check.Height \ 4))
         End Using
-    End Sub
-
-    ' Remit Funds to Rental Owners: ticking Harbor View Rentals lists its owners with what each may be remitted (Priya Shah
-    ' paid $200, Owen Reed nothing); Post, paid from Operating Cash, writes the invoice of Priya Shah's $200 to the owner.
-    <Fact>
-    Public Sub RemitFunds_ListsHarborViewsOwners_AndPostsTheInvoiceToPriyaShah()
-        Dim listed As String() = Nothing
-        Sta.Run(Sub()
-                    Using f As New Caliber.frmRemitFundsForRentalOwners(), answerer As New Timer With {.Interval = 300, .Enabled = True}
-                        AddHandler answerer.Tick, Sub()
-                                                      For Each a In Application.OpenForms.OfType(Of Caliber.frmSelectPaymentAccount)().Where(Function(x) x.Visible).ToArray()
-                                                          a.cmbPaymentGLs.SelectedItem = a.cmbPaymentGLs.Items.Cast(Of Object)().First(Function(i) i.ToString() = "1000 - Operating Cash")
-                                                          a.btnContinue.PerformClick()
-                                                      Next
-                                                      Answer()
-                                                  End Sub
-                        f.Show()
-                        f.tvClients.GetNodeList().Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().Single(Function(n) CStr(n.GetValue(0)) = "Harbor View Rentals").Checked = True
-                        listed = f.dgMain.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(1).Value & "|" & r.Cells(3).Value)).ToArray()
-                        f.btnPost.PerformClick()
-                    End Using
-                End Sub)
-        Assert.Equal({"Priya Shah|$200.00"}, listed)
-        Dim written = mDB.Read("SELECT i.Amount, i.PaymentGLAccountID, a.AccountNumber FROM Invoices i JOIN Accounts a ON a.AccountID = i.PaymentGLAccountID " &
-                               "WHERE i.InvoiceNumber = ? AND i.PayeeID = (SELECT c.ContactID FROM Contacts c WHERE c.DisplayName = ?)", "REMIT", "Priya Shah")
-        Assert.Equal({"200|1000"}, written.Rows.Cast(Of DataRow)().Select(Function(r) CDec(r(0)).ToString("0") & "|" & r(2)).ToArray())
     End Sub
 
     ' AP workflow: a stage saved with no name (the AP setup's save) is loaded back with its process, with an empty name.

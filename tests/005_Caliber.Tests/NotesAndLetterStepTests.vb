@@ -107,7 +107,7 @@ Public Class NotesAndLetterStepTests
                         WaitFor(Function() vendors.Properties.DataSource IsNot Nothing)
                         vendors.EditValue = 1
                         WaitFor(Function() methods.Text <> "")
-                        Member(f, "txtInvoiceNumber").Text = "S43-N1"
+                        Member(f, "txtInvoiceNumber").Text = "GL-1101"
                         Dim view = CType(CType(Member(f, "dgILIS"), ControlsLib.BMDataGridView).MainView, DevExpress.XtraGrid.Views.Grid.GridView)
                         view.FocusedRowHandle = 0
                         view.SetRowCellValue(0, view.Columns("Description"), "Mowing")

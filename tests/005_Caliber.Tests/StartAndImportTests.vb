@@ -147,6 +147,16 @@ Public Module Sta
         AddHandler t.Tick, Sub() Array.ForEach(Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Visible AndAlso d.Modal).ToArray(), reply)
         Return t
     End Function
+
+    ' A timer (300 ms) that closes the status windows the jobs show, then runs also.
+    Public Function Closer(Optional also As Action = Nothing) As Timer
+        Dim t As New Timer With {.Interval = 300, .Enabled = True}
+        AddHandler t.Tick, Sub()
+                               Array.ForEach(Application.OpenForms.OfType(Of Common_Objects.frmStatus)().Where(Function(d) d.Visible).ToArray(), Sub(d) d.Close())
+                               also?.Invoke()
+                           End Sub
+        Return t
+    End Function
 End Module
 
 ' The program's start as My.Application runs it: the splash screen, then the main window.

@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports Xunit
 
 ' Administration jobs that stopped on good input: templates, the checked client lists, the portal's
-' payment providers, Advanced Automation through the task agent stand-in, and global alerts.
+' payment providers and Advanced Automation through the task agent stand-in.
 Public Class TemplatesAndAutomationTests
     Implements IClassFixture(Of LocalDatabase)
 
@@ -121,17 +121,5 @@ Public Class TemplatesAndAutomationTests
         Finally
             host.Stop()
         End Try
-    End Sub
-
-    ' Alerts > Create Global Alert: the global message reaches the assistant's Alerts toolbox (its new alerts).
-    <Fact>
-    Public Sub GlobalAlert_ReachesTheAssistantsAlerts()
-        Dim engine As New Alerts.AlertEngine(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType)
-        Dim alt As New Alerts.Alert With {.AlertDate = Now, .AlertText = "Pool closed Monday for repairs", .AlertEventType = AlmeVo.Enums.AlertEventTypes.ev_SystemMessage}
-        Assert.True(engine.ProcessAlertNonThreaded(alt, False))
-        Dim ds As New DataSet, er As String = ""
-        Dim p = {AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, 3, "@UserID"), AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Date, New Date(2000, 1, 1), "@LastAlertDate")}
-        Assert.True(mDB.Data.ExecuteSPFill("[GetNewUserAlerts]", p, "Alerts", ds, er), er)
-        Assert.Contains(ds.Tables("Alerts").Rows.Cast(Of DataRow)(), Function(r) CInt(r("AlertID")) = alt.AlertID)
     End Sub
 End Class

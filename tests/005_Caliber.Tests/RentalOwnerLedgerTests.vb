@@ -1,0 +1,54 @@
+Imports System.Windows.Forms
+Imports Xunit
+
+' The rental owner ledger, opened from a rental home's Accounting Summary on the sample book, behind the edition check.
+Public Class RentalOwnerLedgerTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        Caliber.Globals.DT = mDB.Data
+        Common_Objects.Globals.DT = mDB.Data
+        Reports.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(0, AlmeVo.Enums.UserTypes.Employee, "manager", "Welcome1")
+        Dim er As String = ""
+        Assert.True(mDB.Data.Login(er), er)
+        Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
+        Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+        Caliber.Globals.gDepositSettings = New Common_Objects.DepositSettings()
+    End Sub
+
+    ' The rental owner ledger (Harbor View Rentals, HVR-0102's Accounting Summary, its
+    ' account opened): its $200.00 charge is listed and the balance line shows it.
+    <Fact>
+    Public Sub RentalOwnerLedger_ListsTheChargeAndItsBalance()
+        Dim rows As Integer = -1, balance As String = "", ticks As Integer = 0
+        Sta.Run(Sub()
+                    Caliber.Globals.fMain = New Caliber.frmMain()
+                    Caliber.Globals.gCore.LoadStubs()
+                    Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(Caliber.Globals.gCore.Clients.Cast(Of Common_Objects.Client)().First(Function(c) c.ClientID = 2))
+                    Caliber.Globals.gCore.CurrentUnitAccount = Common_Objects.CommonFunctions.LoadUnitAccount(5)
+                    Using host As New Form(), summary As New Caliber.frmUnitAccountTransactionAccounts(),
+                          closing As Timer = Closer(Sub()
+                                                        Dim d = Application.OpenForms.OfType(Of Caliber.frmRentalUnitTransactionAccount)().FirstOrDefault(Function(f) f.Visible)
+                                                        If d Is Nothing Then Return
+                                                        ticks += 1
+                                                        If CType(Member(d, "lblTodaysBal"), Control).Text.Contains("9,999.99") AndAlso ticks < 40 Then Return
+                                                        rows = CType(Member(d, "SourceDT"), DataTable).Rows.Count
+                                                        balance = CType(Member(d, "lblTodaysBal"), Control).Text
+                                                        d.Close()
+                                                    End Sub)
+                        host.Controls.Add(summary)
+                        host.Show()
+                        summary.SelectUnitAccount()
+                        Dim grid = CType(Member(summary, "dgMain"), ControlsLib.DJDataGridView)
+                        grid.SelectRow(grid.AllRows(0))
+                        Invoke(summary, "dgMain_CellDoubleClick", Nothing, Nothing)
+                    End Using
+                End Sub)
+        Assert.Equal(1, rows)
+        Assert.Contains("$200.00", balance)
+    End Sub
+End Class
