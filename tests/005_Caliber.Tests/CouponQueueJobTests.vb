@@ -1,8 +1,7 @@
 Imports Xunit
 
-' The coupon queue: coupons queued for two Willow Creek homes as a homeowner's Send Coupon Book queues them (Output to
-' Queue: QueuedCoupon.Save), listed by View Pending Queued Coupons and written by Output Queued Coupons (the
-' association's Optimal coupon list).
+' The coupon queue: coupons queued for two Willow Creek homes by each homeowner's Send Coupon Book (Output to 3rd Party
+' Queue), listed by View Pending Queued Coupons and written by Output Queued Coupons (the association's Optimal coupon list).
 Public Class CouponQueueJobTests
     Implements IClassFixture(Of LocalDatabase)
 
@@ -17,14 +16,46 @@ Public Class CouponQueueJobTests
         Assert.True(mDB.Data.Login(er), er)
         Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+        Caliber.Globals.gDepositSettings = New Common_Objects.DepositSettings()
         If CLng(mDB.Read("SELECT count(*) FROM CouponQueue WHERE ClientID = ?", 1).Rows(0)(0)) = 0 Then Queue()
     End Sub
 
+    ' Send Coupon Book on each home's Assessments ledger (opened from its Accounting Summary), Output to 3rd Party Queue
+    ' ticked, then Process; each message answered with OK.
     Private Sub Queue()
-        Dim er As String = ""
+        Caliber.Globals.gUserSettingsPath = IO.Path.Combine(IO.Path.GetTempPath(), "coupon-book-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar ' where the options form keeps the queue choice
+        IO.Directory.CreateDirectory(Caliber.Globals.gUserSettingsPath)
         For Each account In {1, 2}
-            Assert.True(New BelteLin.QueuedCoupon With {.ClientID = 1, .UnitAccountID = account, .TAcctID = 1, .Frequency = AlmeVo.Enums.StatementFrequencies.Quarterly,
-                                                        .StartDate = New Date(2027, 1, 1), .EndDate = New Date(2027, 12, 31), .Amount = 150D, .CouponDate = New Date(2027, 1, 1)}.Save(er), er)
+            Sta.Run(Sub()
+                        Caliber.Globals.fMain = New Caliber.frmMain()
+                        Caliber.Globals.gCore.LoadStubs()
+                        Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(Caliber.Globals.gCore.Clients.Cast(Of Common_Objects.Client)().First(Function(c) c.ClientID = 1))
+                        Caliber.Globals.gCore.CurrentUnitAccount = Common_Objects.CommonFunctions.LoadUnitAccount(account)
+                        Dim asked As Boolean = False, done As Boolean = False
+                        Using host As New Windows.Forms.Form(), summary As New Caliber.frmUnitAccountTransactionAccounts(),
+                              closing As Windows.Forms.Timer = Closer(Sub()
+                                                                          For Each o In Windows.Forms.Application.OpenForms.OfType(Of Caliber.frmCouponOptions)().Where(Function(x) x.Visible AndAlso x.Tag Is Nothing).ToArray()
+                                                                              o.Tag = "queued"
+                                                                              Member(o, "chkOutputToQueue").Checked = True
+                                                                              o.BeginInvoke(Sub() Click(o, "btnProcess"))
+                                                                          Next
+                                                                          Answer()
+                                                                          Dim d = Windows.Forms.Application.OpenForms.OfType(Of Caliber.frmTransactionAccount)().FirstOrDefault(Function(f) f.Visible)
+                                                                          If d Is Nothing Then Return
+                                                                          If done Then d.Close() : Return
+                                                                          If asked OrElse Member(d, "SourceDT") Is Nothing Then Return
+                                                                          asked = True
+                                                                          d.BeginInvoke(Sub()
+                                                                                            Click(d, "tsbPrintCouponBook")
+                                                                                            done = True
+                                                                                        End Sub)
+                                                                      End Sub)
+                            host.Controls.Add(summary)
+                            host.Show()
+                            summary.SelectUnitAccount()
+                            summary.OpenAccount(1)
+                        End Using
+                    End Sub)
         Next
     End Sub
 
