@@ -165,8 +165,8 @@ Public Class DepositSlipPrinting
 
         ' After this turn the image is 2550 x 1050 pixels. At 304 DPI that is about 345 hundredths
         ' of an inch tall, so the 351 step leaves a small gap between copies. Each copy is drawn
-        ' at that size (its pixels at its resolution, in the page's hundredths of an inch). mUpDown
-        ' moves the page X and mLeftRight moves the page Y because the slip lies sideways.
+        ' at that size (its pixels at its resolution, in the page's hundredths of an inch). mUpDown moves the
+        ' page X and mLeftRight moves the page Y because the slip lies sideways.
         mBMPDepositSlip.RotateFlip(RotateFlipType.Rotate90FlipNone)
         Dim slipSize As New Drawing.SizeF(mBMPDepositSlip.Width * 100.0F / mBMPDepositSlip.HorizontalResolution, mBMPDepositSlip.Height * 100.0F / mBMPDepositSlip.VerticalResolution)
         e.Graphics.DrawImage(mBMPDepositSlip, New Drawing.RectangleF(New Drawing.PointF(left + mUpDown, top + mLeftRight), slipSize))
