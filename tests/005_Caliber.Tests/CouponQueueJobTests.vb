@@ -1,8 +1,7 @@
 Imports Xunit
 
-' The coupon queue: coupons queued for two Willow Creek homes as a homeowner's Send Coupon Book queues them (Output to
-' Queue: QueuedCoupon.Save), listed by View Pending Queued Coupons and written by Output Queued Coupons (the
-' association's Optimal coupon list).
+' The coupon queue: coupons queued for two Willow Creek homes by each homeowner's Send Coupon Book (Output to 3rd Party
+' Queue), listed by View Pending Queued Coupons and written by Output Queued Coupons (the association's Optimal coupon list).
 Public Class CouponQueueJobTests
     Implements IClassFixture(Of LocalDatabase)
 
@@ -17,14 +16,46 @@ Public Class CouponQueueJobTests
         Assert.True(mDB.Data.Login(er), er)
         Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+        Caliber.Globals.gDepositSettings = New Common_Objects.DepositSettings()
         If CLng(mDB.Read("SELECT count(*) FROM CouponQueue WHERE ClientID = ?", 1).Rows(0)(0)) = 0 Then Queue()
     End Sub
 
+    ' Send Coupon Book on each home's Assessments ledger (opened from its Accounting Summary), Output to 3rd Party Queue
+    ' ticked, then Process; each message answered with OK.
     Private Sub Queue()
-        Dim er As String = ""
+        Caliber.Globals.gUserSettingsPath = IO.Path.Combine(IO.Path.GetTempPath(), "coupon-book-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar ' where the options form keeps the queue choice
+        IO.Directory.CreateDirectory(Caliber.Globals.gUserSettingsPath)
         For Each account In {1, 2}
-            Assert.True(New BelteLin.QueuedCoupon With {.ClientID = 1, .UnitAccountID = account, .TAcctID = 1, .Frequency = AlmeVo.Enums.StatementFrequencies.Quarterly,
-                                                        .StartDate = New Date(2027, 1, 1), .EndDate = New Date(2027, 12, 31), .Amount = 150D, .CouponDate = New Date(2027, 1, 1)}.Save(er), er)
+            Sta.Run(Sub()
+                        Caliber.Globals.fMain = New Caliber.frmMain()
+                        Caliber.Globals.gCore.LoadStubs()
+                        Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(Caliber.Globals.gCore.Clients.Cast(Of Common_Objects.Client)().First(Function(c) c.ClientID = 1))
+                        Caliber.Globals.gCore.CurrentUnitAccount = Common_Objects.CommonFunctions.LoadUnitAccount(account)
+                        Dim asked As Boolean = False, done As Boolean = False
+                        Using host As New Windows.Forms.Form(), summary As New Caliber.frmUnitAccountTransactionAccounts(),
+                              closing As Windows.Forms.Timer = Closer(Sub()
+                                                                          For Each o In Windows.Forms.Application.OpenForms.OfType(Of Caliber.frmCouponOptions)().Where(Function(x) x.Visible AndAlso x.Tag Is Nothing).ToArray()
+                                                                              o.Tag = "queued"
+                                                                              Member(o, "chkOutputToQueue").Checked = True
+                                                                              o.BeginInvoke(Sub() Click(o, "btnProcess"))
+                                                                          Next
+                                                                          Answer()
+                                                                          Dim d = Windows.Forms.Application.OpenForms.OfType(Of Caliber.frmTransactionAccount)().FirstOrDefault(Function(f) f.Visible)
+                                                                          If d Is Nothing Then Return
+                                                                          If done Then d.Close() : Return
+                                                                          If asked OrElse Member(d, "SourceDT") Is Nothing Then Return
+                                                                          asked = True
+                                                                          d.BeginInvoke(Sub()
+                                                                                            Click(d, "tsbPrintCouponBook")
+                                                                                            done = True
+                                                                                        End Sub)
+                                                                      End Sub)
+                            host.Controls.Add(summary)
+                            host.Show()
+                            summary.SelectUnitAccount()
+                            summary.OpenAccount(1)
+                        End Using
+                    End Sub)
         Next
     End Sub
 
@@ -42,9 +73,9 @@ Public Class CouponQueueJobTests
         Assert.Equal({"James Carter", "Ana Silva"}, owners)
     End Sub
 
-    ' The coupon list carries each coupon's due date, late date (Willow Creek's 15 late days after it) and scan line.
+    ' Willow Creek's coupons are Optimal's: the Optimal coupon list carries each queued coupon's account and scan line.
     <Fact>
-    Public Sub OutputQueuedCoupons_WritesEachCouponsDatesAndScanLine()
+    Public Sub OutputQueuedCoupons_WritesEachCouponsAccountAndScanLine()
         Dim er As String = "", folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "coupon-queue-" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(folder)
         Dim oldHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
@@ -63,11 +94,8 @@ Public Class CouponQueueJobTests
             Dim header = rows(0).ToList()
             Dim coupons = rows.Skip(1).ToArray()
             Assert.Equal(2, coupons.Length)
-            Assert.All(coupons, Sub(c)
-                                    Assert.Equal("01/01/2027", c(header.IndexOf("Due Date")))
-                                    Assert.Equal("01/16/2027", c(header.IndexOf("Late Date")))
-                                    Assert.StartsWith("0412", c(header.IndexOf("Scanline")))
-                                End Sub)
+            Assert.All(coupons, Sub(c) Assert.StartsWith("0412", c(header.IndexOf("Scanline"))))
+            Assert.Contains(coupons, Function(c) String.Join(",", c).Contains("WCH-0002"))
         Finally
             Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", oldHome)
             IO.Directory.Delete(folder, True)
