@@ -246,8 +246,8 @@ INSERT INTO Clients (ClientName, LegalName, ClientCode, FYStartMonth, DivisionID
 INSERT INTO AccountTypes (AccountType, DebitPositive, DisplayOrder) VALUES
   ('Asset', true, 1), ('Liability', false, 3), ('Bank', true, 2), ('Income', false, 5), ('Expense', true, 6), ('Equity', false, 4);
 INSERT INTO Banks (Name, ShortName, Address1, City, State, Zip, Country, Phone, RoutingNumber, Fractional) VALUES
-  ('First Community Bank', 'FCB', '20 Main St', 'Springfield', 'OR', '97477', 'USA', '555-0200', '123000018', '12-3/1230'),
-  ('Coastal Savings Bank', 'CSB', '5 Pier Rd', 'Springfield', 'OR', '97477', 'USA', '555-0300', '321000021', '32-1/3210');
+  ('First Community Bank', 'FCB', '20 Main St', 'Springfield', 'OR', '97477', 'USA', '555-0200', '123000013', '12-3/1230'),
+  ('Coastal Savings Bank', 'CSB', '5 Pier Rd', 'Springfield', 'OR', '97477', 'USA', '555-0300', '321000022', '32-1/3210');
 INSERT INTO Accounts (ClientID, AccountNumber, AccountName, AccountTypeID, DisplayOrder, IsBankLink, BankID, BankAccountNumber, Reserve, CheckNumberSeries, StartingCheckNumber) VALUES
   (1, '1000', 'Operating Cash', 3, 1, true, 1, '4400110001', false, 0, 1001),
   (1, '1010', 'Reserve Cash', 3, 2, true, 2, '5500110002', true, 0, 1),

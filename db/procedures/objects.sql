@@ -1408,16 +1408,17 @@ BEGIN
   END IF;
 END $$;
 
--- ScheduleItem: "savescheduleitem" (@NewID out) adds or changes a row of ScheduleItems.
+-- ScheduleItem: "savescheduleitem" (@NewID out) adds or changes a row of ScheduleItems (Inactive, which ScheduleItem reads:
+-- the task not to be processed).
 CREATE OR REPLACE FUNCTION savescheduleitem(p_itemid integer, p_itemname varchar, p_tasktype integer, p_intervaltype integer, p_interval integer, p_taskid integer, p_processthistask boolean, p_schedtime timestamp, OUT NewID integer)
 LANGUAGE plpgsql AS $$
 BEGIN
   IF coalesce(p_itemid, 0) > 0 THEN
-    UPDATE ScheduleItems SET ItemName = p_itemname, TaskType = p_tasktype, IntervalType = p_intervaltype, Interval = p_interval, TaskID = p_taskid, ProcessThisTask = p_processthistask, SchedTime = p_schedtime WHERE ItemID = p_itemid;
+    UPDATE ScheduleItems SET ItemName = p_itemname, TaskType = p_tasktype, IntervalType = p_intervaltype, Interval = p_interval, TaskID = p_taskid, ProcessThisTask = p_processthistask, Inactive = NOT p_processthistask, SchedTime = p_schedtime WHERE ItemID = p_itemid;
     NewID := p_itemid;
   ELSE
-    INSERT INTO ScheduleItems (ItemName, TaskType, IntervalType, Interval, TaskID, ProcessThisTask, SchedTime)
-    VALUES (p_itemname, p_tasktype, p_intervaltype, p_interval, p_taskid, p_processthistask, p_schedtime) RETURNING ItemID INTO NewID;
+    INSERT INTO ScheduleItems (ItemName, TaskType, IntervalType, Interval, TaskID, ProcessThisTask, Inactive, SchedTime)
+    VALUES (p_itemname, p_tasktype, p_intervaltype, p_interval, p_taskid, p_processthistask, NOT p_processthistask, p_schedtime) RETURNING ItemID INTO NewID;
   END IF;
 END $$;
 
@@ -1724,10 +1725,16 @@ BEGIN
   END IF;
 END $$;
 
--- ClientContactXXX.LoadPhones, Contact: "EXEC LoadPhones <RefType>, <RefID>" -> the object's phones.
-CREATE OR REPLACE FUNCTION LoadPhones(p_RefType integer, p_RefID integer) RETURNS SETOF Phones
+-- ClientContactXXX.LoadPhones, Contact: "EXEC LoadPhones <RefType>, <RefID>" -> the object's phones, each with the name
+-- of its type (PhoneTypeName; PhoneType is the type's place in the PhoneTypes list, as frmPhone saves it).
+DROP FUNCTION IF EXISTS LoadPhones(integer, integer);
+DROP VIEW IF EXISTS PhoneDetail;
+CREATE VIEW PhoneDetail AS
+  SELECT p.*, t.PhoneType AS PhoneTypeName
+  FROM Phones p LEFT JOIN (SELECT x.PhoneType, row_number() OVER (ORDER BY x.PhoneTypeID) AS Place FROM PhoneTypes x) t ON t.Place = p.PhoneType;
+CREATE OR REPLACE FUNCTION LoadPhones(p_RefType integer, p_RefID integer) RETURNS SETOF PhoneDetail
 LANGUAGE sql STABLE AS $$
-  SELECT * FROM Phones p WHERE p.RefType = $1 AND p.RefID = $2 AND NOT p.IsDeleted ORDER BY p.IsPrimary DESC, p.PhoneID
+  SELECT * FROM PhoneDetail p WHERE p.RefType = $1 AND p.RefID = $2 AND NOT p.IsDeleted ORDER BY p.IsPrimary DESC, p.PhoneID
 $$;
 
 -- ClientContactXXX.LoadEmailAddresses, LeaseProfile: "EXEC LoadEmails <RefType>, <RefID>" -> the object's e-mail addresses.
@@ -3033,7 +3040,8 @@ BEGIN
   END IF;
 END $$;
 
--- CheckSetting: "SaveCheckSetting" (@NewID out) adds or changes a row of CheckSettings.
+-- CheckSetting: "SaveCheckSetting" (@NewID out) adds or changes a row of CheckSettings; a layout saved as default is the
+-- only default.
 CREATE OR REPLACE FUNCTION SaveCheckSetting(p_CheckSettingID integer, p_Name varchar, p_IsDefault boolean, p_Position integer, p_Dimensions integer, p_Logo boolean, p_ClientName boolean, p_Phone boolean, p_UpperSigLine boolean, p_LowerSigLine boolean, p_UpperSig boolean, p_LowerSig boolean, p_Center boolean, p_MICRAmount boolean, p_Memo boolean, p_Address boolean, p_ClientNameFontName varchar, p_ClientNameFontStyle integer, p_ClientNameFontSize real, p_ClientPhoneFontName varchar, p_ClientPhoneFontStyle integer, p_ClientPhoneFontSize real, p_ClientAddressFontName varchar, p_ClientAddressFontStyle integer, p_ClientAddressFontSize real, p_CheckNumberFontName varchar, p_CheckNumberFontStyle integer, p_CheckNumberFontSize real, p_DateFontName varchar, p_DateFontStyle integer, p_DateFontSize real, p_AddresseeFontName varchar, p_AddresseeFontStyle integer, p_AddresseeFontSize real, p_AmountFontName varchar, p_AmountFontStyle integer, p_AmountFontSize real, p_AmountTextFontName varchar, p_AmountTextFontStyle integer, p_AmountTextFontSize real, p_MailingAddressFontName varchar, p_MailingAddressFontStyle integer, p_MailingAddressFontSize real, p_MemoFontName varchar, p_MemoFontStyle integer, p_MemoFontSize real, p_PayeeUpperCase boolean, p_HeaderFontName varchar, p_HeaderFontStyle integer, p_HeaderFontSize real, p_RowsFontName varchar, p_RowsFontStyle integer, p_RowsFontSize real, p_Headers text, p_Rows text, p_dy integer, p_UsePrePrintedCheckStock boolean, p_ReturnAddressLeft integer, p_ReturnAddressTop integer, p_UserID integer, p_AddresseeUpDown integer, p_AddresseeLeftRight integer, p_WrittenAmountUpDown integer, p_WrittenAmountLeftRight integer, p_VoidCheckAFter boolean, p_VoidCheckAfterText varchar, OUT NewID integer)
 LANGUAGE plpgsql AS $$
 BEGIN
@@ -3043,6 +3051,9 @@ BEGIN
   ELSE
     INSERT INTO CheckSettings (Name, IsDefault, Position, Dimensions, Logo, ClientName, Phone, UpperSigLine, LowerSigLine, UpperSig, LowerSig, Center, MICRAmount, Memo, Address, ClientNameFontName, ClientNameFontStyle, ClientNameFontSize, ClientPhoneFontName, ClientPhoneFontStyle, ClientPhoneFontSize, ClientAddressFontName, ClientAddressFontStyle, ClientAddressFontSize, CheckNumberFontName, CheckNumberFontStyle, CheckNumberFontSize, DateFontName, DateFontStyle, DateFontSize, AddresseeFontName, AddresseeFontStyle, AddresseeFontSize, AmountFontName, AmountFontStyle, AmountFontSize, AmountTextFontName, AmountTextFontStyle, AmountTextFontSize, MailingAddressFontName, MailingAddressFontStyle, MailingAddressFontSize, MemoFontName, MemoFontStyle, MemoFontSize, PayeeUpperCase, HeaderFontName, HeaderFontStyle, HeaderFontSize, RowsFontName, RowsFontStyle, RowsFontSize, Headers, Rows, dy, UsePrePrintedCheckStock, ReturnAddressLeft, ReturnAddressTop, AddresseeUpDown, AddresseeLeftRight, WrittenAmountUpDown, WrittenAmountLeftRight, VoidCheckAFter, VoidCheckAfterText)
     VALUES (p_Name, p_IsDefault, p_Position, p_Dimensions, p_Logo, p_ClientName, p_Phone, p_UpperSigLine, p_LowerSigLine, p_UpperSig, p_LowerSig, p_Center, p_MICRAmount, p_Memo, p_Address, p_ClientNameFontName, p_ClientNameFontStyle, p_ClientNameFontSize, p_ClientPhoneFontName, p_ClientPhoneFontStyle, p_ClientPhoneFontSize, p_ClientAddressFontName, p_ClientAddressFontStyle, p_ClientAddressFontSize, p_CheckNumberFontName, p_CheckNumberFontStyle, p_CheckNumberFontSize, p_DateFontName, p_DateFontStyle, p_DateFontSize, p_AddresseeFontName, p_AddresseeFontStyle, p_AddresseeFontSize, p_AmountFontName, p_AmountFontStyle, p_AmountFontSize, p_AmountTextFontName, p_AmountTextFontStyle, p_AmountTextFontSize, p_MailingAddressFontName, p_MailingAddressFontStyle, p_MailingAddressFontSize, p_MemoFontName, p_MemoFontStyle, p_MemoFontSize, p_PayeeUpperCase, p_HeaderFontName, p_HeaderFontStyle, p_HeaderFontSize, p_RowsFontName, p_RowsFontStyle, p_RowsFontSize, p_Headers, p_Rows, p_dy, p_UsePrePrintedCheckStock, p_ReturnAddressLeft, p_ReturnAddressTop, p_AddresseeUpDown, p_AddresseeLeftRight, p_WrittenAmountUpDown, p_WrittenAmountLeftRight, p_VoidCheckAFter, p_VoidCheckAfterText) RETURNING CheckSettingID INTO NewID;
+  END IF;
+  IF p_IsDefault THEN
+    UPDATE CheckSettings SET IsDefault = false WHERE IsDefault AND CheckSettingID <> NewID;
   END IF;
 END $$;
 

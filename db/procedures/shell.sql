@@ -281,7 +281,7 @@ CREATE VIEW shell_SearchRows AS
 -- preferred language (32). A vendor's tax ID is searched where it stands as text (EIN, TaxID): the encrypted FedTaxID that
 -- Vendor.Save writes is the program's to read. The mailing address searches (3, 27), e-mail and phone show the contact's
 -- mailing address (the unit's where the contact has it the same). The level and ID (0 division, 1 client, 2 group) narrow
--- it unless everywhere is set (vendors serve every client).
+-- it unless everywhere is set (vendors serve every client; invoices and AP checks, a client's, stand at a group by its client).
 DROP FUNCTION IF EXISTS Search(integer, boolean, integer, integer, varchar, integer);
 CREATE OR REPLACE FUNCTION Search(SearchType integer, Everywhere boolean, SearchLevel integer, ObjectID integer, SearchText varchar, UserID integer)
 RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
@@ -338,7 +338,8 @@ DECLARE
 BEGIN
   IF SearchType NOT IN (17, 30) AND NOT Everywhere AND ObjectID <> 0 THEN
     q := 'SELECT x.* FROM (' || q || ') x WHERE ($1[3]::integer = 0 AND x.DivisionID = $1[4]::integer)
-      OR ($1[3]::integer = 1 AND x.ClientID = $1[4]::integer) OR ($1[3]::integer = 2 AND x.GroupID = $1[4]::integer)';
+      OR ($1[3]::integer = 1 AND x.ClientID = $1[4]::integer) OR ($1[3]::integer = 2 AND (x.GroupID = $1[4]::integer
+        OR ($1[1]::integer IN (12, 13) AND x.ClientID = (SELECT g.ClientID FROM Groups g WHERE g.GroupID = $1[4]::integer))))';
   END IF;
   RETURN NEXT tsql_open('search', q, SearchType::text, SearchText, SearchLevel::text, ObjectID::text);
 END $$;

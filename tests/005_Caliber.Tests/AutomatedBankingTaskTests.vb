@@ -91,4 +91,24 @@ Public Class AutomatedBankingTaskTests
                 End Sub)
         Assert.True(ticked)
     End Sub
+
+    ' A task saved with Active unticked opens unticked again from the scheduled tasks' list (its row, Edit).
+    <Fact>
+    Public Sub ATaskSavedInactive_OpensFromTheListInactive()
+        Dim active As Boolean = True
+        Sta.Run(Sub()
+                    SetIntegration(1, 2)
+                    Dim si = NewTask(1, Sub(f) CType(Member(f, "chkActive"), ControlsLib.TGCheckBox).Checked = False)
+                    Using f As New Caliber.frmScheduleItems(False), answerer = Answer(Sub(d)
+                                                                                          If TypeOf d Is Common_Objects.frmAutomatedBankingIntegration Then active = CType(Member(d, "chkActive"), ControlsLib.TGCheckBox).Checked
+                                                                                          d.Close()
+                                                                                      End Sub)
+                        f.Show()
+                        Dim grid = CType(Member(f, "dgMain"), ControlsLib.DJDataGridView)
+                        grid.SelectRow(grid.AllRows.First(Function(r) CType(r.Tag, Common_Objects.ScheduleItem).ItemID = si.ItemID))
+                        Click(f, "tsbEdit")
+                    End Using
+                End Sub)
+        Assert.False(active)
+    End Sub
 End Class

@@ -75,6 +75,22 @@ Public Class BankIntegrationSettingsTests
         Assert.Equal({"Other", "Task Agent"}, {choice, partner})
     End Sub
 
+    ' Each sample bank with a contact entered is saved on the Master Bank List as it stands, its routing number kept.
+    <Fact>
+    Public Sub SampleBanks_SaveWithTheirRoutingNumbers()
+        Dim routing = mDB.Read("SELECT RoutingNumber FROM Banks WHERE BankID IN (?, ?) ORDER BY BankID", 1, 2).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray()
+        Sta.Run(Sub()
+                    For Each bank In {1, 2}
+                        WithBank(bank, Nothing, Sub(f)
+                                                    CType(Member(f, "txtContact"), Control).Text = "Lee Chan"
+                                                    SaveBank(f)
+                                                End Sub)
+                    Next
+                End Sub)
+        Assert.Equal({"Lee Chan|" & routing(0), "Lee Chan|" & routing(1)},
+                     mDB.Read("SELECT COALESCE(Contact, '') || '|' || RoutingNumber FROM Banks WHERE BankID IN (?, ?) ORDER BY BankID", 1, 2).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray())
+    End Sub
+
     ' New Invoice Entry (Willow Creek HOA, Greenway Landscaping) whose bank accounts are on MutualPay
     ' banks: Mutual Pay stays among the payment methods once the vendor is chosen, as the bank account's
     ' choice offers it.

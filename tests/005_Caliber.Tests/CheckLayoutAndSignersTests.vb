@@ -27,12 +27,12 @@ Public Class CheckLayoutAndSignersTests
     End Function
 
     ' A timer on the UI thread that answers each modal box with OK, and names a new check layout.
-    Private Shared Function Answerer() As Timer
+    Private Shared Function Answerer(Optional name As String = "Wide Check") As Timer
         Dim t As New Timer With {.Interval = 200}
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToArray()
                                    Dim all = Descendants(f).ToList()
-                                   If f.Text = "Check Setting Name" Then all.OfType(Of TextBox)().First().Text = "Wide Check"
+                                   If f.Text = "Check Setting Name" Then all.OfType(Of TextBox)().First().Text = name
                                    Dim ok = all.OfType(Of Button)().FirstOrDefault(Function(b) b.Visible AndAlso b.Text.Replace("&", "") = "OK")
                                    If ok IsNot Nothing Then ok.PerformClick()
                                Next
@@ -57,6 +57,28 @@ Public Class CheckLayoutAndSignersTests
                     End Using
                 End Sub)
         Assert.Equal({"Wide Check"}, Fill("SELECT Name FROM CheckSettings").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray())
+    End Sub
+
+    ' Check layouts: a layout saved as default, then a second one, leave the second the one default, which the form
+    ' opens on again.
+    <Fact>
+    Public Sub CheckLayout_TheLayoutSavedLastAsDefault_IsTheDefault()
+        Dim shown As String = ""
+        Sta.Run(Sub()
+                    For Each name In {"Wide Check", "Bottom Voucher"}
+                        Using answer = Answerer(name), f As New Caliber.frmCheckLayout
+                            f.Show()
+                            Field(Of ControlsLib.BMComboBox)(f, "cboCheckSettings").SelectedIndex = 0
+                            Field(Of ControlsLib.TGCheckBox)(f, "chkDefault").Checked = True
+                            Click(f, "btnSave")
+                        End Using
+                    Next
+                    Using f As New Caliber.frmCheckLayout
+                        f.Show()
+                        shown = CType(Field(Of ControlsLib.BMComboBox)(f, "cboCheckSettings").SelectedItem, Common_Objects.CheckSetting).Name
+                    End Using
+                End Sub)
+        Assert.Equal("Bottom Voucher", shown)
     End Sub
 
     ' Vendors (Manage Vendors, Mailing Matrix tab): the vendor's kind of correspondence is listed with its choice of mail

@@ -33,8 +33,9 @@ Public Class SearchKindsTests
         Throw New MissingFieldException(owner.GetType().Name, name)
     End Function
 
-    ' Picks the kind, types the text and clicks Search; gives back the rows of the results window (their cells' texts).
-    Private Function Search(kind As String, text As String) As String()()
+    ' Picks the kind, types the text and clicks Search, everywhere or (group given) with that group chosen in the tree;
+    ' gives back the rows of the results window (their cells' texts).
+    Private Function Search(kind As String, text As String, Optional group As String = Nothing) As String()()
         Dim rows As String()() = Nothing, er As String = ""
         ' The search's worker opens the connection the program saved (the login form saves it).
         Dim home As String = IO.Path.Combine(IO.Path.GetTempPath(), "search-kinds-" & Guid.NewGuid().ToString("N"))
@@ -56,7 +57,21 @@ Public Class SearchKindsTests
                             tv.LoadControl()
                             f.Show()
                             f.GetType().GetMethod("LoadForm", Any).Invoke(f, Nothing) ' as its Load does
-                            Member(f, "chkEverywhere").Checked = True
+                            Member(f, "chkEverywhere").Checked = group Is Nothing
+                            If group IsNot Nothing Then
+                                ' The sample associations are inactive: the tree shows them after Show Inactive Clients; their
+                                ' branches load as they open.
+                                Dim toggle As Object = Member(tv, "tsbShowHideInactiveClients")
+                                If CStr(toggle.Caption) = "Show Inactive Clients" Then toggle.PerformClick()
+                                Dim tree = CType(Member(tv, "tvMain"), DevExpress.XtraTreeList.TreeList), node As DevExpress.XtraTreeList.Nodes.TreeListNode = Nothing
+                                WaitFor(Function()
+                                            Dim nodes = tree.GetNodeList().Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().ToList()
+                                            node = nodes.FirstOrDefault(Function(n) TypeOf n.Tag Is Common_Objects.Group AndAlso CType(n.Tag, Common_Objects.Group).Name = group)
+                                            nodes.Where(Function(n) n.HasChildren AndAlso Not n.Expanded).ToList().ForEach(Sub(n) n.Expanded = True)
+                                            Return node IsNot Nothing
+                                        End Function)
+                                tree.FocusedNode = node
+                            End If
                             Dim kinds As Object = Member(f, "cboSearch")
                             kinds.SelectedItem = CType(kinds.Properties.Items, IEnumerable).Cast(Of Object)().First(Function(i) i.ToString() = kind)
                             Member(f, "txtSearch").Text = text
@@ -82,6 +97,14 @@ Public Class SearchKindsTests
         Assert.Equal({"Willow Creek HOA|GL-1001|Greenway Landscaping|$450.00", "Willow Creek HOA|GL-1002|Greenway Landscaping|$300.00",
                       "Willow Creek HOA|GL-1003|Greenway Landscaping|$210.00"},
                      rows.Select(Function(r) String.Join("|", r.Take(4))).OrderBy(Function(s) s).ToArray())
+    End Sub
+
+    ' Invoice Number "GL-" with the group Willow Creek Homes chosen in the tree: the invoices of its association.
+    <Fact>
+    Public Sub InvoiceNumber_AtAGroup_ListsItsAssociationsInvoices()
+        Dim rows = Search("Invoice Number", "GL-", "Willow Creek Homes")
+        Assert.Equal({"Willow Creek HOA|GL-1001", "Willow Creek HOA|GL-1002", "Willow Creek HOA|GL-1003"},
+                     rows.Select(Function(r) r(0) & "|" & r(1)).OrderBy(Function(s) s).ToArray())
     End Sub
 
     ' Preferred Language "French": the owners who prefer it (Tom Baker, Owen Reed), shown with their client and address.

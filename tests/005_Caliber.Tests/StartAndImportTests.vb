@@ -120,10 +120,8 @@ Public Module Sta
         End Using
     End Sub
 
-    ' Saves the bank chosen on the Master Bank List (its routing number one the check writer takes).
+    ' Saves the bank chosen on the Master Bank List.
     Public Sub SaveBank(f As Form)
-        CType(Member(f, "txtCheckingRoutingNumber"), Control).Text = "021000021"
-        CType(Member(f, "txtFractional"), Control).Text = ""
         Click(f, "btnSave")
     End Sub
 
