@@ -57,29 +57,6 @@ Public Class AssetContactAndTemplateTests
         Assert.Equal("Linda Park", shown)
     End Sub
 
-    ' Owner Accounts > Contacts > Edit (frmContact, Phone Numbers): each owner's stored phone shows its type (James
-    ' Carter's Home, Priya Shah's Mobile).
-    <Fact>
-    Public Sub ContactEdit_ShowsThePhonesTypes()
-        Dim types As New List(Of String)
-        For Each account In {1, 4}
-            Dim ds As New DataSet, er As String = ""
-            Assert.True(mDB.Data.SelectFill("EXEC LoadUnitAccountContacts " & account, "Con", ds, er), er)
-            Dim cp As New CaliberData.ConnectionParameters(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, SharedObjects.Globals.gUsr)
-            Dim con As New CommonClasses.Contact(cp, ds.Tables("Con").Rows(0))
-            Sta.Run(Sub()
-                        Caliber.Globals.fMain = New Caliber.frmMain()
-                        Using f As New Caliber.frmContact(1)
-                            f.LoadForm(con, Nothing)
-                            f.Show()
-                            f.uCnt.tabMain.SelectedTabPage = f.uCnt.pPhoneNumbers
-                            types.Add(CStr(f.uCnt.uPhones.gvMain.GetRowCellValue(0, "PhoneTypeName")))
-                        End Using
-                    End Sub)
-        Next
-        Assert.Equal({"Home", "Mobile"}, types.ToArray())
-    End Sub
-
     ' Templates > Fence Violation Notice > Assignments > Selected Clients, tick Willow Creek HOA, Save:
     ' the template is assigned to that client.
     <Fact>

@@ -20,17 +20,18 @@ Public Class ContactPhonesTests
         Caliber.Globals.gCore.LoadStubs()
     End Sub
 
-    Private Function JamesCarter() As CommonClasses.Contact
+    ' The contact of that name among the account's, as the unit's contact list loads it.
+    Private Function Owner(account As Integer, name As String) As CommonClasses.Contact
         Dim ds As New DataSet, er As String = ""
-        Assert.True(mDB.Data.SelectFill("EXEC LoadUnitAccountContacts 1", "Con", ds, er), er)
+        Assert.True(mDB.Data.SelectFill("EXEC LoadUnitAccountContacts " & account, "Con", ds, er), er)
         Dim cp As New CaliberData.ConnectionParameters(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, SharedObjects.Globals.gUsr)
-        Return New CommonClasses.Contact(cp, ds.Tables("Con").Rows.Cast(Of DataRow)().First(Function(r) CStr(r("DisplayName")) = "James Carter"))
+        Return New CommonClasses.Contact(cp, ds.Tables("Con").Rows.Cast(Of DataRow)().First(Function(r) CStr(r("DisplayName")) = name))
     End Function
 
     ' The phone typed in the phone dialog and saved with the contact is among the contact's phones when it is loaded again.
     <Fact>
     Public Sub ContactEdit_ANewPhone_IsAmongThePhonesWhenTheContactIsLoadedAgain()
-        Dim con = JamesCarter()
+        Dim con = Owner(1, "James Carter")
         Sta.Run(Sub()
                     Using f As New Caliber.frmContact(1), answer As New Timer With {.Interval = 200, .Enabled = True}
                         AddHandler answer.Tick, Sub()
@@ -48,7 +49,25 @@ Public Class ContactPhonesTests
                         f.btnSave.PerformClick()
                     End Using
                 End Sub)
-        Assert.Equal({"(541) 555-0701", "(541) 555-0199"}, JamesCarter().Phones.Select(Function(p) p.ToString()).ToArray())
+        Assert.Equal({"(541) 555-0701", "(541) 555-0199"}, Owner(1, "James Carter").Phones.Select(Function(p) p.ToString()).ToArray())
+    End Sub
+
+    ' Contacts > Edit > Phone Numbers: each owner's stored phone shows its type (James Carter's Home, Priya Shah's Mobile).
+    <Fact>
+    Public Sub ContactEdit_ShowsThePhonesTypes()
+        Dim types As New List(Of String)
+        For Each con In {Owner(1, "James Carter"), Owner(4, "Priya Shah")}
+            Sta.Run(Sub()
+                        Caliber.Globals.fMain = New Caliber.frmMain()
+                        Using f As New Caliber.frmContact(1)
+                            f.LoadForm(con, Nothing)
+                            f.Show()
+                            f.uCnt.tabMain.SelectedTabPage = f.uCnt.pPhoneNumbers
+                            types.Add(CStr(f.uCnt.uPhones.gvMain.GetRowCellValue(0, "PhoneTypeName")))
+                        End Using
+                    End Sub)
+        Next
+        Assert.Equal({"Home", "Mobile"}, types.ToArray())
     End Sub
 
 End Class
