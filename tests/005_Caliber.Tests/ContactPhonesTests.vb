@@ -22,10 +22,8 @@ Public Class ContactPhonesTests
 
     ' The contact of that name among the account's, as the unit's contact list loads it.
     Private Function Owner(account As Integer, name As String) As CommonClasses.Contact
-        Dim ds As New DataSet, er As String = ""
-        Assert.True(mDB.Data.SelectFill("EXEC LoadUnitAccountContacts " & account, "Con", ds, er), er)
         Dim cp As New CaliberData.ConnectionParameters(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, SharedObjects.Globals.gUsr)
-        Return New CommonClasses.Contact(cp, ds.Tables("Con").Rows.Cast(Of DataRow)().First(Function(r) CStr(r("DisplayName")) = name))
+        Return New CommonClasses.Contact(cp, mDB.Read("EXEC LoadUnitAccountContacts ?", account).Rows.Cast(Of DataRow)().First(Function(r) CStr(r("DisplayName")) = name))
     End Function
 
     ' The phone typed in the phone dialog and saved with the contact is among the contact's phones when it is loaded again.
