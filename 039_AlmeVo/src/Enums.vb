@@ -3381,17 +3381,17 @@ Public Class Enums
     Public Enum PostingCodeTypes
         Charge = 0
         Credit = 1
-        ' Names the Common_Objects files use that no member above stands for.
-        AR = 2
-        GL = 3
+        ' Names the Common_Objects files use: AR for charges, GL for payments (posted to the ledger on either basis).
+        AR = Charge
+        GL = Credit
         Payments = Credit ' the name the interest process form (002) gives payment codes
         ' Names the 005 (Caliber) files use.
-        AccountsReceivable = AR
-        CLC = 5
+        AccountsReceivable = Credit
+        CLC = Credit
         Charges = Charge
-        Debit = 7
-        Normal = 8
-        Payable = 9
+        Debit = Credit
+        Normal = Credit
+        Payable = Credit
         Payment = Credit
         RentCollection = 11
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.

@@ -51,6 +51,32 @@ Public Class BillingEntryAndDelinquencyTests
                 End Sub)
     End Sub
 
+    ' Billing Entry (frmBilling, Post): a row of the payment code PMT (150.00) for each of WCH-0002 and WCH-0003 is
+    ' stored as a payment, below zero, so what each home owes falls.
+    <Fact>
+    Public Sub BillingEntry_PaymentRows_AreStoredAsPayments()
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmBilling(False, 600, 900, 0, 0), answerer As New Timer With {.Interval = 300, .Enabled = True}
+                        AddHandler answerer.Tick, Sub() Answer()
+                        f.Show()
+                        Dim grid = CType(f.Controls.Find("dgMain", True)(0), DevExpress.XtraGrid.GridControl)
+                        Dim view = CType(grid.MainView, DevExpress.XtraGrid.Views.Grid.GridView)
+                        Dim g = grid.Controls.OfType(Of DataGridView)().First()
+                        For Each home In {"2", "3"}
+                            g.CurrentCell = g.Rows(g.RowCount - 1).Cells(view.Columns("Client Name").VisibleIndex)
+                            g.BeginEdit(True)
+                            g.EditingControl.Text = "Willow Creek HOA"
+                            g.EndEdit()
+                            Application.DoEvents()
+                            Dim row = CType(view.GetRow(view.FocusedRowHandle), DataRowView)
+                            row("Account #") = home : row("Posting Code") = "3" : row("Cost Center") = "1" : row("Posting Date") = #3/2/2026# : row("Amount") = 150D : row.EndEdit()
+                        Next
+                        Click(f, "btnPost")
+                    End Using
+                End Sub)
+        Assert.Equal({-150D, -150D}, mDB.Read("SELECT Amount FROM ARTransactions WHERE PostingCodeID = 3 AND PostingDate = ? ORDER BY UnitAccountID", #3/2/2026#).Rows.Cast(Of DataRow)().Select(Function(r) CDec(r(0))).ToArray())
+    End Sub
+
     ' Delinquency (Run Delinquency Process, "Run Auto-Application of Payments ... Prior" ticked): the payments are applied
     ' first, so only the two homes that owe (WCH-0002, WCH-0003) are found, not WCH-0001, which has paid.
     <Fact>

@@ -8,9 +8,11 @@ Imports Xunit
 Public Class LedgerJobTests
     Implements IClassFixture(Of LocalDatabase)
 
+    Private ReadOnly mDB As LocalDatabase
     Private ReadOnly mData As CaliberData.Data
 
     Public Sub New(db As LocalDatabase)
+        mDB = db
         mData = db.Data
         Globals.DT = mData
         SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, UserTypes.Employee, "manager", "")
@@ -47,5 +49,17 @@ Public Class LedgerJobTests
         Assert.True(tp.PostBatchReversalAREnhanced(mData, er), er)
         Assert.Equal(rev.ID, Scalar("SELECT ARTransactionID FROM ARTransactions WHERE ReversalID = 1 AND Amount = -150 AND PostingDate = '2026-02-01'"))
         Assert.Equal(1, Scalar("SELECT count(*) FROM ARTransactions WHERE ARTransactionID = 1 AND Reversed AND ReversalID = " & rev.ID))
+    End Sub
+
+    ' The batch viewer's Reverse on a payment (ARTransaction.ReverseEntry, as ReverseItem runs it): Ana Silva's 100.00
+    ' payment (WCH-0002) is taken back out of Operating Cash (1000) and put back on the receivables (1200).
+    <Fact>
+    Public Sub PaymentReversal_TakesTheCashBackOut()
+        Dim balance = Function(account As String) CDec(mDB.Read("SELECT coalesce(sum(CASE WHEN g.Debit THEN g.Amount ELSE -g.Amount END), 0) FROM GeneralLedger g JOIN Accounts a ON a.AccountID = g.AccountID WHERE a.ClientID = 1 AND a.AccountNumber = ?", account).Rows(0)(0))
+        Dim cash = balance("1000"), receivables = balance("1200"), er As String = ""
+        Dim ds As New DataSet
+        Assert.True(mData.SelectFill("SELECT * FROM ARTransactions WHERE ARTransactionID = 5", "P", ds, er), er)
+        Assert.True(New ARTransaction(ds.Tables("P").Rows(0), 1).ReverseEntry(mData, #2/20/2026#, False, "Returned check", er), er)
+        Assert.Equal({cash - 100D, receivables + 100D}, {balance("1000"), balance("1200")})
     End Sub
 End Class
