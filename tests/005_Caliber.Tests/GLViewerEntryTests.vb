@@ -100,4 +100,20 @@ Public Class GLViewerEntryTests
         Dim lines = mDB.Read("SELECT a.AccountNumber, coalesce(g.LongDescription, '') FROM GeneralLedger g JOIN Accounts a ON a.AccountID = g.AccountID WHERE g.Description = ? ORDER BY 1", "WCH-0001 Payment")
         Assert.Equal({"1000|Paid at the front desk", "1200|"}, lines.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & "|" & r(1)).ToArray())
     End Sub
+
+    ' Reverse on a bank transfer's row (the date offered, Yes): the reversal's line on 1000 Operating Cash is listed under
+    ' the GL source.
+    <Fact>
+    Public Sub Reverse_ListsTheReversalAsAGLEntry()
+        Dim opened As New List(Of String), source As String = Nothing
+        Sta.Run(Sub()
+                    Using answer = Answering("", opened)
+                        Transfer("Roof fund")
+                        WithViewerOn("Roof fund", Sub(f, row) f.bbiReverse.PerformClick())
+                        Dim reversal = CStr(mDB.Read("SELECT g.Description FROM GeneralLedger g JOIN Accounts a ON a.AccountID = g.AccountID WHERE a.ClientID = 1 AND a.AccountNumber = ? AND g.Description LIKE ?", "1000", "REVERSAL%").Rows(0)(0))
+                        WithViewerOn(reversal, Sub(f, row) source = CStr(CType(f.GetType().GetField("_dgMainGL", Any).GetValue(f), ControlsLib.DJDataGridView).GetCellValue(row, 2)))
+                    End Using
+                End Sub)
+        Assert.Equal("GL", source)
+    End Sub
 End Class

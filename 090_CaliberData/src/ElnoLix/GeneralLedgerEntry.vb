@@ -18,36 +18,36 @@ Public Class GeneralLedgerEntry
         BankRec
         OtherDep
         DepositEntry
-        Voids ' the reversing entries of a voided payment (053)
-        Expenses ' the expense credits central disbursing (022) posts when it reverses a disbursement
+        Voids = AP ' the reversing entries of a voided payment (053)
+        Expenses = AP ' the expense credits central disbursing (022) posts when it reverses a disbursement
         ' The name the AP classes (035) post invoices under.
         APInvoice = AP
         ' Names the invoice entry part (024) uses: the payables source, and the payments posted against it.
         Accounts_Payable = AP
-        ACPayments = Expenses + 1
-        ' Sources the BelteLin (070) files post under: AP checks and the automated AR process.
-        APCheck = ACPayments + 1
-        ARProcess = ACPayments + 2
+        ACPayments = AP
+        ' Sources the BelteLin (070) files post under: the lockbox payment batches and the automated AR process.
+        APCheck = AR
+        ARProcess = AR
     ' Names the 005 (Caliber) files use.
-    ARReversal = 8
+    ARReversal = BankRec ' the reversal of a reconciliation's entries
     GLReconciliation = BankRec
     ManualGLEntry = GL
-    System = 11
+    System = AR
         ' Names the 005 (Caliber) files use.
         AccountsReceivable = AR
-        ARPayment = ARProcess + 1
-        ARSystem = ARProcess + 2
-        Architectural = ARProcess + 3
+        ARPayment = AR
+        ARSystem = AR
+        Architectural = AR
         BankTransfer = GL ' the chart of accounts' transfer between two bank accounts: a GL entry
-        Manual = ARProcess + 5
-        None = ARProcess + 6
-        PostFlags = ARProcess + 7
+        Manual = AR
+        None = AR
+        PostFlags = AR
         ' Names the program (005) uses: the same as a member above, or one no member above stands for.
         APPayments = APCheck
         BasicEntry = GL
         Standard = GL
         ' Names the 005 (Caliber) files use.
-        CentralDisbursing = 18
+        CentralDisbursing = AP
         ' The names the 005 journal entry, deposit and billing forms use.
         Accounting = GL
         JournalEntry = ManualGLEntry
@@ -55,8 +55,8 @@ Public Class GeneralLedgerEntry
         OtherDeposit = OtherDep
         ' Names the GL viewer (005) shows sources under.
         DepEntry = DepositEntry
-        Reversal = 21
-        cdAR = 22 ' central disbursing's AR entries
+        Reversal = GL
+        cdAR = AR ' central disbursing's AR entries
     End Enum
 
     Private mGLID As Integer
