@@ -1,8 +1,8 @@
 #!/usr/bin/env bash
-# Starts the program under Mono and Xvfb, with the local data host (db/setup.sh sample) named by
-# CALIBER_PGSQL. At start the program reads the registry value that a Windows machine with .NET
-# Framework 4 holds (NDP\v4\Full Install = 1); Mono, which serves that framework, keeps its registry
-# in files and lacks the value, so it is written there first.
+# Starts the program under Mono (on the user's display, or Xvfb where there is none), with the local data
+# host (db/setup.sh sample) named by CALIBER_PGSQL. At start the program reads the registry value that a
+# Windows machine with .NET Framework 4 holds (NDP\v4\Full Install = 1); Mono, which serves that framework,
+# keeps its registry in files and lacks the value, so it is written there first.
 set -e
 cd "$(dirname "$0")/.."
 key="/etc/mono/registry/LocalMachine/software/microsoft/net framework setup/ndp/v4/full"
@@ -31,5 +31,21 @@ if [ ! -f "$appdata/update-urls.json" ]; then
     "$appdata" "$appdata" > "$appdata/update-urls.json"
 fi
 cd 005_Caliber/src/bin/Debug
-# The program is written for a US locale (its currency text, dates); Mono takes its culture from LANG.
-env LANG=en_US.UTF-8 MONO_IOMAP=all xvfb-run -a mono Caliber.exe "$@"
+# Where the user has no connection settings (Caliber/ConnectionSettings.xml beside update-urls.json), the program's
+# own class saves the one Tools > Connection Settings saves for the data host started above: Direct, with a SQL
+# Server connection string, which the data host stand-in serves.
+if [ ! -f "$appdata/ConnectionSettings.xml" ]; then
+  MONO_IOMAP=all csharp -r:AlmeVo.dll -r:CaliberData.dll /dev/stdin >/dev/null <<'EOF'
+var settings = new CaliberData.ConnectionSettings();
+string error = "";
+settings.Load(ref error);
+settings.ConnectionType = AlmeVo.Enums.ConnectionTypes.Direct;
+settings.ConnectionString = "Provider=SQLOLEDB;Server=local;Database=caliber;UID=caliber;PWD=caliber";
+settings.Save(ref error);
+EOF
+fi
+# The program runs on the user's display where there is one, else on a display of its own (Xvfb). It is written
+# for a US locale (its currency text, dates); Mono takes its culture from LANG.
+display=(xvfb-run -a)
+[ -n "${DISPLAY:-}" ] && display=()
+env LANG=en_US.UTF-8 MONO_IOMAP=all "${display[@]}" mono Caliber.exe "$@"
