@@ -122,7 +122,7 @@ LANGUAGE sql STABLE AS $$
 $$;
 
 -- DataCore.Units.LoadStubs: "EXEC LoadStub_Units <GroupID>" -> the group's homes (Unit(row, True)), each with the area drawn
--- for it on the group's plat map (PlatMappings, ItemType 0 a home), which the plat mapper draws, and its violation and
+-- for it on the group's plat map (the shape the plat mapper saves on the home, SavePolyData), and its violation and
 -- maintenance color bits (GetColorBitmask), which the unit list and plat map colour by.
 DROP FUNCTION IF EXISTS LoadStub_Units(integer);
 CREATE OR REPLACE FUNCTION LoadStub_Units(GroupID integer)
@@ -134,9 +134,8 @@ LANGUAGE sql STABLE AS $$
     (SELECT trim(COALESCE(c.FirstName, '') || ' ' || COALESCE(c.LastName, '')) FROM UnitAccounts a JOIN LinkContactToUnitAccount l ON l.UnitAccountID = a.UnitAccountID
        JOIN Contacts c ON c.ContactID = l.ContactID
      WHERE a.UnitID = u.UnitID AND a.IsCurrent AND NOT a.IsDeleted AND NOT c.IsDeleted ORDER BY l.IsPrimary DESC, c.ContactID LIMIT 1),
-    u.Address2, u.City, u.State, u.ZipCode, u.Country, u.InActive, m.PolyID, m.PolyData, GetColorBitmask(3, u.UnitID, 0), GetColorBitmask(3, u.UnitID, 1)
-  FROM Units u LEFT JOIN LATERAL (SELECT x.PolyID, x.PolyData FROM PlatMappings x WHERE x.ItemType = 0 AND x.RefID = u.UnitID AND NOT x.IsDeleted
-                                  ORDER BY x.PolyID DESC LIMIT 1) m ON true
+    u.Address2, u.City, u.State, u.ZipCode, u.Country, u.InActive, u.PolyID, u.PolyData, GetColorBitmask(3, u.UnitID, 0), GetColorBitmask(3, u.UnitID, 1)
+  FROM Units u
   WHERE u.GroupID = $1 AND NOT u.IsDeleted ORDER BY u.LotNumber, u.UnitID
 $$;
 

@@ -1275,6 +1275,10 @@ namespace DevExpress.XtraGrid.Views.Grid
                 if (a.Options.UseBackColor || !a.BackColor.IsEmpty) st.BackColor = a.BackColor;
                 if (!a.ForeColor.IsEmpty) st.ForeColor = a.ForeColor;
                 if (a.Options.UseFont) st.Font = a.Font;
+                // a second colour: the cells' background is the gradient from BackColor to BackColor2 (GradientMode)
+                if (a.BackColor2.IsEmpty) return;
+                using (var b = new System.Drawing.Drawing2D.LinearGradientBrush(e.RowBounds, a.BackColor, a.BackColor2, a.GradientMode)) e.Graphics.FillRectangle(b, e.RowBounds);
+                e.PaintParts &= ~DataGridViewPaintParts.Background;
             };
             g.CellPainting += (s, e) =>
             {
@@ -1308,7 +1312,7 @@ namespace DevExpress.XtraGrid.Views.Grid
                 if (app.Font != null) e.CellStyle.Font = app.Font;
                 var args = new RowCellCustomDrawEventArgs(new GraphicsCache(e.Graphics), e.CellBounds, app, h, col, GetRowCellValue(h, col), Convert.ToString(e.FormattedValue));
                 var pe = e;
-                args.DefaultPainter = () => pe.Paint(pe.CellBounds, DataGridViewPaintParts.All);
+                args.DefaultPainter = () => pe.Paint(pe.CellBounds, pe.PaintParts);
                 if (RaiseCustomDrawCell(args)) e.Handled = true;
             };
             g.RowHeightInfoNeeded += (s, e) =>

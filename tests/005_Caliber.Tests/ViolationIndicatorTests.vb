@@ -40,4 +40,43 @@ Public Class ViolationIndicatorTests
                     End Using
                 End Sub)
     End Sub
+
+    ' Home 1's lot as the plat mapper saves it: the group's plat map, showing all violations, fills it red, and
+    ' each Unit List row is painted in the colour the program gives it (white where it gives none).
+    <Fact>
+    Public Sub GroupPlatMapAndUnitList_PaintTheHomesColours()
+        Sta.Run(Sub()
+                    Caliber.Globals.fMain = New Caliber.frmMain()
+                    Dim er As String = ""
+                    Dim home As New Common_Objects.Unit(1) With {.PolyData = "0|10,10|60,10|60,60|10,60"}
+                    Assert.True(home.SavePlatMap(er), er)
+                    Caliber.Globals.gCore.LoadStubs()
+                    Dim group = CType(Caliber.Globals.gCore.GetObjectFromID(DataCore.Core.MainObjectTypes.Group, 1), Common_Objects.Group)
+                    Assert.True(group.UploadPlatImage(New Bitmap(120, 80), er), er)
+                    Caliber.Globals.gCore.Units.LoadStubs(group, "")
+                    Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(group)
+                    Using plat As New Caliber.frmDXPlatMap()
+                        plat.LoadForm()
+                        plat.ChangeToggleState(AlmeVo.Enums.ToggleStates.Aggregate)
+                        Dim lot = CType(CType(Member(plat, "pbPlat"), Windows.Forms.PictureBox).Image, Bitmap).GetPixel(35, 35)
+                        Assert.True(lot.R > lot.G + 40, lot.ToString())
+                    End Using
+                    Using f As New Caliber.frmUnitList(False, False, AlmeVo.Enums.Dashboards.ucGroup)
+                        f.Show()
+                        f.LoadForm()
+                        Dim grid = CType(GetType(Caliber.frmUnitList).GetProperty("dgMain", Any).GetValue(f), ControlsLib.DJDataGridView)
+                        Dim shown = grid.Controls.OfType(Of Windows.Forms.DataGridView)().Single()
+                        Using painted As New Bitmap(shown.Width, shown.Height)
+                            shown.DrawToBitmap(painted, New Rectangle(Point.Empty, painted.Size))
+                            Dim first As Integer = shown.Columns.Cast(Of Windows.Forms.DataGridViewColumn)().First(Function(c) c.Visible).Index
+                            For i As Integer = 0 To grid.AllRows.Count - 1
+                                Dim cell = shown.GetCellDisplayRectangle(first, i, False)
+                                Dim want = grid.GetCustomColor(grid.AllRows(i)), got = painted.GetPixel(cell.Right - 3, cell.Bottom - 3)
+                                If want = Color.Transparent Then want = Color.White
+                                Assert.True(Math.Abs(CInt(want.R) - got.R) + Math.Abs(CInt(want.G) - got.G) + Math.Abs(CInt(want.B) - got.B) < 90, i & ": " & got.ToString())
+                            Next
+                        End Using
+                    End Using
+                End Sub)
+    End Sub
 End Class
