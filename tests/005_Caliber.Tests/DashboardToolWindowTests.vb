@@ -34,18 +34,21 @@ Public Class DashboardToolWindowTests
     End Function
 
     ' Account dashboard of the second home, in its default layout: Accounting Summary and
-    ' Contacts are loaded as the dashboard opens, and View > Documents shows the Documents window.
+    ' Contacts are loaded as the dashboard opens, View > Documents shows the Documents window, and
+    ' Charts starts closed, as View > Account > Charts reads at start: one click opens it, the next closes it.
     <Fact>
     Public Sub AccountDashboard_LoadsAndShowsItsToolWindows()
         Sta.Run(Sub()
                     Caliber.Globals.fMain = New Caliber.frmMain()
-                    GetType(Caliber.frmMain).GetProperty("mAdmin", Any).SetValue(Caliber.Globals.fMain, New Caliber.ucAdmin())
+                    Dim admin As New Caliber.ucAdmin()
+                    GetType(Caliber.frmMain).GetProperty("mAdmin", Any).SetValue(Caliber.Globals.fMain, admin)
                     Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(New Common_Objects.Client(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1) With {.ClientID = 1})
                     Caliber.Globals.gCore.CurrentUnit = New Common_Objects.Unit(2)
                     Caliber.Globals.gCore.CurrentUnitAccount = Common_Objects.CommonFunctions.LoadUnitAccount(2)
                     Using host As New Form With {.Width = 1280, .Height = 800}, dashboard As New Caliber.ucAcct With {.Dock = DockStyle.Fill},
                           closer As New Timer With {.Interval = 300, .Enabled = True}
                         AddHandler closer.Tick, Sub() Array.ForEach(Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal OrElse TypeOf f Is Common_Objects.frmStatus).ToArray(), Sub(f) f.Close())
+                        admin.uAcct = dashboard
                         host.Controls.Add(dashboard)
                         host.Show()
                         ' The dashboard's loaders load a tool window only where this answers True.
@@ -54,6 +57,13 @@ Public Class DashboardToolWindowTests
                         Assert.True(loads("Contacts"))
                         dashboard.ToggleToolbox1("Documents", True)
                         Assert.Equal(DockVisibility.Visible, dashboard.Controls.OfType(Of DockPanel)().Single(Function(p) p.Text = "Documents").Visibility)
+                        Dim charts = dashboard.Controls.OfType(Of DockPanel)().Single(Function(p) p.Text = "Charts")
+                        Dim chartsItem = CType(Member(Caliber.Globals.fMain, "ChartsAccountToolStripMenuItem"), DevExpress.XtraBars.BarItem)
+                        Assert.Equal(DockVisibility.AutoHide, charts.Visibility)
+                        chartsItem.PerformClick()
+                        Assert.Equal(DockVisibility.Visible, charts.Visibility)
+                        chartsItem.PerformClick()
+                        Assert.Equal(DockVisibility.AutoHide, charts.Visibility)
                         Sta.WaitForToolWindowWorkers(dashboard)
                     End Using
                 End Sub)
