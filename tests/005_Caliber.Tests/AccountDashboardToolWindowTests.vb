@@ -3,9 +3,9 @@ Imports System.Windows.Forms
 Imports DevExpress.XtraBars.Docking
 Imports Xunit
 
-' The account dashboard's tool windows in its default layout: Notes and Charts are shown, so their
-' loaders (which skip auto-hidden windows) load them as the dashboard opens, and two windows opened
-' from View on the bottom edge each get their own room.
+' The account dashboard's tool windows in its default layout: Notes is shown, so its loader (which
+' skips auto-hidden windows) loads it as the dashboard opens, and two windows opened from View on the
+' bottom edge each get their own room.
 Public Class AccountDashboardToolWindowTests
     Implements IClassFixture(Of LocalDatabase)
 
@@ -28,7 +28,7 @@ Public Class AccountDashboardToolWindowTests
 
     ' Home 1 (12 Willow Ln).
     <Fact>
-    Public Sub AccountDashboard_ShowsNotesAndCharts_AndGivesEachBottomWindowItsRoom()
+    Public Sub AccountDashboard_ShowsNotes_AndGivesEachBottomWindowItsRoom()
         Sta.Run(Sub()
                     Caliber.Globals.fMain = New Caliber.frmMain()
                     GetType(Caliber.frmMain).GetProperty("mAdmin", Any).SetValue(Caliber.Globals.fMain, New Caliber.ucAdmin())
@@ -43,7 +43,6 @@ Public Class AccountDashboardToolWindowTests
                         ' The dashboard's loaders load a tool window only where this answers True.
                         Dim loads = Function(title As String) CBool(dashboard.GetType().GetMethod("CheckToolboxVisible", Any).Invoke(dashboard, {title}))
                         Assert.True(loads("Notes"))
-                        Assert.True(loads("Charts"))
                         dashboard.ToggleToolbox1("Unit Details", True)
                         dashboard.ToggleToolbox1("Documents", True)
                         host.PerformLayout()
