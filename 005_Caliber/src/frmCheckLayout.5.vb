@@ -354,7 +354,7 @@ Partial Class frmCheckLayout
 
 		rTop.Checked = True
 
-		cboDimensions.SelectedItem = 0
+		cboDimensions.SelectedIndex = 0
 
 		chkDefault.Checked = False
 

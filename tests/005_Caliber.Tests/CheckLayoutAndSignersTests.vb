@@ -45,7 +45,8 @@ Public Class CheckLayoutAndSignersTests
         Return c.Controls.Cast(Of Control)().SelectMany(Function(k) {k}.Concat(Descendants(k)))
     End Function
 
-    ' Check layouts (Accounting > Check Layouts, Save): a new layout the user names is saved with its fonts and their sizes.
+    ' Check layouts (Accounting > Check Layouts, Save): a new layout the user names is saved with its fonts and their sizes,
+    ' on the first check size the form lists (8.5 X 3.5), so checks print in it.
     <Fact>
     Public Sub CheckLayout_ANewLayout_IsSaved()
         Dim er As String = ""
@@ -56,7 +57,7 @@ Public Class CheckLayoutAndSignersTests
                         Click(f, "btnSave")
                     End Using
                 End Sub)
-        Assert.Equal({"Wide Check"}, Fill("SELECT Name FROM CheckSettings").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray())
+        Assert.Equal({"Wide Check 0"}, Fill("SELECT Name, Dimensions FROM CheckSettings").Rows.Cast(Of DataRow)().Select(Function(r) r(0) & " " & r(1)).ToArray())
     End Sub
 
     ' Check layouts: a layout saved as default, then a second one, leave the second the one default, which the form
