@@ -246,7 +246,7 @@ Partial Public Class frmTransactionAccount
         For Each oPO As PrintOutObject In Me.mArPrintOut
             e.Graphics.DrawImage(oPO.BMP, oPO.DestRect.X, oPO.DestRect.Y, oPO.BMP.Width * 100.0F / oPO.BMP.HorizontalResolution, oPO.BMP.Height * 100.0F / oPO.BMP.VerticalResolution)
 
-            e.Graphics.DrawImage(oPO.BMP, oPO.DestRect, New RectangleF(0!, 0!, oPO.BMP.Width, oPO.BMP.Height), GraphicsUnit.Pixel)
+            e.Graphics.DrawImage(oPO.BMP, oPO.DestRect)
         Next
 
         ' The images are dropped after one page so a later print does not draw them again.

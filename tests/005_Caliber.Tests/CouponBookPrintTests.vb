@@ -1,0 +1,67 @@
+Imports System.Windows.Forms
+Imports Xunit
+
+' A coupon book: Send Coupon Book on a home's transaction account (frmTransactionAccount), opened from the
+' Accounting Summary, printed with the default coupon layout to the default printer, the print queue of services.sh.
+' With the stand-in services up (a printer among them), a run of its own (.ci/test: the trait Needs=services).
+<Trait("Needs", "services")>
+Public Class CouponBookPrintTests
+    Implements IClassFixture(Of LocalDatabase), IClassFixture(Of StandInServices)
+
+    Private ReadOnly mDB As LocalDatabase
+    Private ReadOnly mQueue As StandInServices
+
+    Public Sub New(db As LocalDatabase, queue As StandInServices)
+        mDB = db
+        mQueue = queue
+        Caliber.Globals.DT = mDB.Data
+        Common_Objects.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(0, AlmeVo.Enums.UserTypes.Employee, "manager", "Welcome1")
+        Dim er As String = ""
+        Assert.True(mDB.Data.Login(er), er)
+        Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+        Caliber.Globals.gCore.LoadStubs()
+        Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
+        Caliber.Globals.gDepositSettings = New Common_Objects.DepositSettings()
+    End Sub
+
+    ' Each coupon (a 6.0625-inch picture) is drawn in its slot of the page, 6.19 inches wide, so the amount and date
+    ' at its right lie on the page.
+    <Fact>
+    Public Sub CouponBook_DrawsEachCouponInItsSlot()
+        Dim er As String = ""
+        Assert.True(New Common_Objects.CouponSetting() With {.Name = "Book coupon", .IsDefault = True, .CouponDimensions = AlmeVo.Enums.CouponSizes.Small}.Save(er), er)
+        Sta.Run(Sub()
+                    Caliber.Globals.fMain = New Caliber.frmMain()
+                    Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(New Common_Objects.Client(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1) With {.ClientID = 1})
+                    Caliber.Globals.gCore.CurrentUnitAccount = Common_Objects.CommonFunctions.LoadUnitAccount(1)
+                    Caliber.Globals.gCore.CurrentUnitAccount.Unit = New Common_Objects.Unit(1)
+                    Dim sent As Boolean = False
+                    Using host As New Form(), summary As New Caliber.frmUnitAccountTransactionAccounts(),
+                          answerer As New Timer With {.Interval = 300, .Enabled = True}
+                        AddHandler answerer.Tick, Sub()
+                                                      Array.ForEach(Application.OpenForms.OfType(Of Common_Objects.frmStatus)().Where(Function(f) f.Visible).ToArray(), Sub(f) f.Close())
+                                                      Dim options = Application.OpenForms.OfType(Of Caliber.frmCouponOptions)().FirstOrDefault(Function(f) f.Visible)
+                                                      If options IsNot Nothing Then Click(options, "btnProcess") : Return
+                                                      Answer() ' a message, the print dialog: OK
+                                                      Dim account = Application.OpenForms.OfType(Of Caliber.frmTransactionAccount)().FirstOrDefault(Function(f) f.Visible)
+                                                      If account Is Nothing Then Return
+                                                      If sent Then account.Close() : Return
+                                                      sent = True
+                                                      account.BeginInvoke(Sub() Click(account, "tsbPrintCouponBook"))
+                                                  End Sub
+                        host.Controls.Add(summary)
+                        host.Show()
+                        summary.SelectUnitAccount()
+                        summary.OpenAccount(1)
+                    End Using
+                End Sub)
+        Dim pdf = Assert.Single(StandInServices.WaitFor(Function() mQueue.Printed, 1))
+        Dim list = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdfimages", "-list """ & pdf & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim images = list.StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Skip(2).Select(Function(l) l.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)).ToArray()
+        list.WaitForExit()
+        ' Columns: page num type width height ... object ID x-ppi y-ppi; a picture's width in inches is its width over its x-ppi.
+        Assert.NotEmpty(images)
+        Assert.All(images, Sub(i) Assert.InRange(CInt(i(3)) / CInt(i(12)), 6.0, 6.2))
+    End Sub
+End Class
