@@ -94,9 +94,10 @@ Partial Public Class frmBatchViewer
             stubSpace = stubSpace - checkYAdj * 1.25
             checkStubSpace = checkStubSpace - checkYAdj * 1.25
             e.Graphics.DrawImage(bmpCheck, checkX, checkSpace, bmpCheck.Width * 100.0F / bmpCheck.HorizontalResolution, bmpCheck.Height * 100.0F / bmpCheck.VerticalResolution)
+            Dim stubSize As New Drawing.SizeF(bmpStub.Width * 100.0F / bmpStub.HorizontalResolution, bmpStub.Height * 100.0F / bmpStub.VerticalResolution)
             ' The stub bitmap is drawn twice, at both stub offsets.
-            e.Graphics.DrawImage(bmpStub, checkX, stubSpace, bmpStub.Width * 100.0F / bmpStub.HorizontalResolution, bmpStub.Height * 100.0F / bmpStub.VerticalResolution)
-            e.Graphics.DrawImage(bmpStub, checkX, checkStubSpace, bmpStub.Width * 100.0F / bmpStub.HorizontalResolution, bmpStub.Height * 100.0F / bmpStub.VerticalResolution)
+            e.Graphics.DrawImage(bmpStub, checkX, stubSpace, stubSize.Width, stubSize.Height)
+            e.Graphics.DrawImage(bmpStub, checkX, checkStubSpace, stubSize.Width, stubSize.Height)
             'End Change in Print area for TFS - 11613
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod, ex)

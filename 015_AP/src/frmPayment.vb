@@ -647,9 +647,10 @@ Public Class frmPayment
         StubY -= AdjUpDown * 1.25
 
         e.Graphics.DrawImage(bmpCheck, CheckX, CheckY, bmpCheck.Width * 100.0F / bmpCheck.HorizontalResolution, bmpCheck.Height * 100.0F / bmpCheck.VerticalResolution)
+        Dim stubSize As New Drawing.SizeF(bmpStub.Width * 100.0F / bmpStub.HorizontalResolution, bmpStub.Height * 100.0F / bmpStub.VerticalResolution)
         ' StubX is used here as the vertical position of the first stub.
-        e.Graphics.DrawImage(bmpStub, CheckX, StubX, bmpStub.Width * 100.0F / bmpStub.HorizontalResolution, bmpStub.Height * 100.0F / bmpStub.VerticalResolution)
-        e.Graphics.DrawImage(bmpStub, CheckX, StubY, bmpStub.Width * 100.0F / bmpStub.HorizontalResolution, bmpStub.Height * 100.0F / bmpStub.VerticalResolution)
+        e.Graphics.DrawImage(bmpStub, CheckX, StubX, stubSize.Width, stubSize.Height)
+        e.Graphics.DrawImage(bmpStub, CheckX, StubY, stubSize.Width, stubSize.Height)
 
 
     End Sub

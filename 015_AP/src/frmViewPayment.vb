@@ -631,8 +631,9 @@ Public Class frmViewPayment
         yStub11 = CInt(yStub11 - (adjAdjUpDown * 1.25))
 
         e.Graphics.DrawImage(img, x, yCheck, img.Width * 100.0F / img.HorizontalResolution, img.Height * 100.0F / img.VerticalResolution)
-        e.Graphics.DrawImage(stubImg, x, yCheck1, stubImg.Width * 100.0F / stubImg.HorizontalResolution, stubImg.Height * 100.0F / stubImg.VerticalResolution)
-        e.Graphics.DrawImage(stubImg, x, yStub11, stubImg.Width * 100.0F / stubImg.HorizontalResolution, stubImg.Height * 100.0F / stubImg.VerticalResolution)
+        Dim stubSize As New System.Drawing.SizeF(stubImg.Width * 100.0F / stubImg.HorizontalResolution, stubImg.Height * 100.0F / stubImg.VerticalResolution)
+        e.Graphics.DrawImage(stubImg, x, yCheck1, stubSize.Width, stubSize.Height)
+        e.Graphics.DrawImage(stubImg, x, yStub11, stubSize.Width, stubSize.Height)
 
 
     End Sub

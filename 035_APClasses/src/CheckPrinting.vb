@@ -699,9 +699,10 @@ Public Class CheckPrinting
             StubTop -= (adjUD * 1.25)
             yStubAd -= (adjUD * 1.25)
             yStubInv -= (adjUD * 1.25)
+            Dim stubSize As New Drawing.SizeF(curPage.Stub.Image.Width * 100.0F / curPage.Stub.Image.HorizontalResolution, curPage.Stub.Image.Height * 100.0F / curPage.Stub.Image.VerticalResolution)
             ' The same stub image is drawn twice per sheet, once at each stub position.
-            e.Graphics.DrawImage(curPage.Stub.Image, skew, yStubAd, curPage.Stub.Image.Width * 100.0F / curPage.Stub.Image.HorizontalResolution, curPage.Stub.Image.Height * 100.0F / curPage.Stub.Image.VerticalResolution)
-            e.Graphics.DrawImage(curPage.Stub.Image, skew, yStubInv, curPage.Stub.Image.Width * 100.0F / curPage.Stub.Image.HorizontalResolution, curPage.Stub.Image.Height * 100.0F / curPage.Stub.Image.VerticalResolution)
+            e.Graphics.DrawImage(curPage.Stub.Image, skew, yStubAd, stubSize.Width, stubSize.Height)
+            e.Graphics.DrawImage(curPage.Stub.Image, skew, yStubInv, stubSize.Width, stubSize.Height)
             e.Graphics.DrawImage(curPage.Check.Image, skew, StubTop, curPage.Check.Image.Width * 100.0F / curPage.Check.Image.HorizontalResolution, curPage.Check.Image.Height * 100.0F / curPage.Check.Image.VerticalResolution)
 
         Catch ex As Exception
