@@ -39,9 +39,7 @@ Public Class CheckPrintingPageTests
                     End Using
                 End Sub)
         Dim pdf = Assert.Single(StandInServices.WaitFor(Function() mQueue.Printed, 1))
-        Dim list = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdfimages", "-list """ & pdf & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Dim images = list.StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Skip(2).Select(Function(l) l.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)).ToArray()
-        list.WaitForExit()
+        Dim images = StandInServices.ImageList(pdf)
         ' Columns: page num type width height ... object ID x-ppi y-ppi.
         Assert.Equal({"304x304"}, images.Select(Function(i) i(12) & "x" & i(13)).Distinct().ToArray())
     End Sub

@@ -57,9 +57,7 @@ Public Class CouponBookPrintTests
                     End Using
                 End Sub)
         Dim pdf = Assert.Single(StandInServices.WaitFor(Function() mQueue.Printed, 1))
-        Dim list = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdfimages", "-list """ & pdf & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Dim images = list.StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Skip(2).Select(Function(l) l.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)).ToArray()
-        list.WaitForExit()
+        Dim images = StandInServices.ImageList(pdf)
         ' Columns: page num type width height ... object ID x-ppi y-ppi; a picture's width in inches is its width over its x-ppi.
         Assert.NotEmpty(images)
         Assert.All(images, Sub(i) Assert.InRange(CInt(i(3)) / CInt(i(12)), 6.0, 6.2))

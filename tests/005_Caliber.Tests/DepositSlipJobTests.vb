@@ -57,10 +57,7 @@ Public Class DepositSlipJobTests
                     End Using
                 End Sub)
         Dim pdf = Assert.Single(StandInServices.WaitFor(Function() mQueue.Printed, 1))
-        Dim list As New Diagnostics.Process With {.StartInfo = New Diagnostics.ProcessStartInfo("pdfimages", "-list """ & pdf & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}}
-        list.Start()
-        Dim images = list.StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Skip(2).Select(Function(l) l.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)).ToArray()
-        list.WaitForExit()
+        Dim images = StandInServices.ImageList(pdf)
         ' Columns: page num type width height color comp bpc enc interp object ID x-ppi y-ppi: each copy is drawn at the
         ' slip's own 304 DPI.
         Assert.NotEmpty(images)

@@ -54,7 +54,13 @@ Public Class StandInServices
         Return CInt(line.Substring(6).Trim())
     End Function
     Public Shared Function Images(pdf As String) As Integer
-        Return Tool("pdfimages", "-list " & pdf).Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Skip(2).Count()
+        Return ImageList(pdf).Length
+    End Function
+    ' The pictures of a PDF file, a row of columns each (pdfimages -list: page num type width height color comp bpc enc
+    ' interp object ID x-ppi y-ppi ...).
+    Public Shared Function ImageList(pdf As String) As String()()
+        Return Tool("pdfimages", "-list """ & pdf & """").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Skip(2).
+            Select(Function(l) l.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)).ToArray()
     End Function
     Private Shared Function Tool(name As String, args As String) As String
         Dim p = Process.Start(New ProcessStartInfo(name, args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
