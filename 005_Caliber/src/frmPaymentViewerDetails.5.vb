@@ -82,8 +82,8 @@ Partial Public Class frmPaymentViewerDetails
                 If InvoiceNumbers <> "" Then InvoiceNumbers = "Invoice # " & InvoiceNumbers
                 Dim pStub As Boolean = False
 
-                ' Every listed type turns the stub on. ManualWire and any type not listed leave
-                ' pStub False.
+                ' Every listed type is passed to PrintCheck as silent (stored, not printed). A check,
+                ' ManualWire and any type not listed leave pStub False and print.
                 Select Case NewPayment.PaymentType1
                     Case Enums.PaymentTypes.ACH
                         pStub = True
@@ -94,8 +94,6 @@ Partial Public Class frmPaymentViewerDetails
                     Case Enums.PaymentTypes.WireTransfer
                         pStub = True
                     Case Enums.PaymentTypes.WireTransferDraft
-                        pStub = True
-                    Case Enums.PaymentTypes.Check
                         pStub = True
                     Case Enums.PaymentTypes.CheckQUAVENO
                         pStub = True

@@ -852,11 +852,9 @@ Public Class frmViewPayment
 
             Dim bIsOnLinePayment As Boolean = False
 
-            ' Manual, CaliPay and any type not listed pass False to PrintCheck.
+            ' A check, Manual, CaliPay and any type not listed pass False to PrintCheck and print.
             Select Case newPayment.PaymentType1
                 Case Enums.PaymentTypes.ACH
-                    bIsOnLinePayment = True
-                Case Enums.PaymentTypes.Check
                     bIsOnLinePayment = True
                 Case Enums.PaymentTypes.OnlineCheck
                     bIsOnLinePayment = True

@@ -505,7 +505,7 @@ LANGUAGE sql STABLE AS $$
 $$;
 
 -- frmPaymentViewerDetails (reissue): "EXEC LoadLineItemsForReissuedPayment <PaymentID>, <InvoiceID>" -> the
--- invoice's lines the payment paid, each at what it paid.
+-- invoice's lines the payment paid, each at what it paid, also once its void (ReversePayment) has freed them.
 CREATE OR REPLACE FUNCTION LoadLineItemsForReissuedPayment(PaymentID integer, InvoiceID integer) RETURNS TABLE (LineItemID integer, InvoiceID integer,
   VendorCodeID integer, VendorCode varchar, Description varchar, LongDescription text, ExpenseGLAccountID integer, Amount numeric, CostCenterID integer,
   Quantity numeric, UnitOfMeasure varchar, UnitPrice numeric, Is1099Item boolean, Adjustment numeric, WorkOrderNumber varchar, PostingDate timestamp,
@@ -514,7 +514,7 @@ LANGUAGE sql STABLE AS $$
   SELECT l.LineItemID, l.InvoiceID, l.VendorCodeID, l.VendorCode, l.Description, l.LongDescription, l.ExpenseGLAccountID, ap.Amount, l.CostCenterID,
     l.Quantity, l.UnitOfMeasure, l.UnitPrice, l.Is1099Item, l.Adjustment, l.WorkOrderNumber, l.PostingDate, l.VendorCredit, l.ManualVendorCredit
   FROM AppliedPaymentsAP ap JOIN InvoiceLineItems l ON l.LineItemID = ap.LineItemID
-  WHERE ap.PaymentID = $1 AND ap.InvoiceID = $2 AND NOT ap.IsDeleted ORDER BY l.LineItemID
+  WHERE ap.PaymentID = $1 AND ap.InvoiceID = $2 ORDER BY l.LineItemID
 $$;
 
 -- PaymentItem, CommonClasses (check printing): "EXEC GetLineItemsWithBalances <InvoiceID>" -> the

@@ -188,7 +188,8 @@ Public Class LedgerRequestsAndTaxFormTests
 
     ' The AP payment view of Bright Spark Electric's check 2001 (Harbor View Rentals), Void & Reissue:
     ' the reissue is posted in an Invoice Payments batch (BatchTypes.InvoicePayments), as the
-    ' payment viewer's own void and reissue does.
+    ' payment viewer's own void and reissue does, and the new check pays the invoice's $180.00 again
+    ' with its GL pair.
     <Fact>
     Public Sub PaymentVoidAndReissue_PostsInAnInvoicePaymentsBatch()
         Dim paymentID = CInt(mDB.Read("SELECT PaymentID FROM Payments WHERE ClientID = 2 AND CheckNumber = '2001'").Rows(0)(0)), clicked As Boolean = False
@@ -221,6 +222,10 @@ Public Class LedgerRequestsAndTaxFormTests
                 End Sub)
         Assert.Equal("Invoice Payments", CStr(mDB.Read("SELECT COALESCE(max(t.BatchType), '') FROM Batch b LEFT JOIN BatchTypes t ON t.BatchTypeID = b.BatchTypeID WHERE b.SupportingText = ?",
                                                        "Void and reissue of payment (PaymentID = " & paymentID & ")").Rows(0)(0)))
+        Dim reissued = mDB.Read("SELECT coalesce(string_agg((SELECT sum(a.Amount) FROM AppliedPaymentsAP a WHERE a.PaymentID = p.PaymentID AND NOT a.IsDeleted) || ' applied, ' || " &
+                                "(SELECT count(*) FROM GeneralLedger g WHERE g.TransactionID = p.GLTransactionID AND p.GLTransactionID > 0 AND NOT g.IsDeleted) || ' GL rows', '; '), '') " &
+                                "FROM Payments p JOIN Batch b ON b.BatchID = p.BatchID WHERE b.SupportingText = ? AND NOT p.Voided", "Void and reissue of payment (PaymentID = " & paymentID & ")")
+        Assert.Equal("180.0000 applied, 2 GL rows", CStr(reissued.Rows(0)(0)))
     End Sub
 
     ' The AP payment view of a printed check (Bright Spark Electric's check 2001 with its check picture): the picture
