@@ -306,16 +306,16 @@ Public Class TransactionProcess
                 ' and -25 give 75, and since bLoadedPos stays False the first entry takes the
                 ' credit account.
                 nTransTotal = Math.Abs(nTransTotal)
-                ' The GL pair is written for accrual clients, GL-type posting codes and payments
-                ' (Credit-type codes, debiting the code's debit account: the bank), so a cash-basis
+                ' The GL pair is written for accrual clients and GL-type posting codes (GL is the
+                ' Credit type: payments, debiting the code's debit account, the bank), so a cash-basis
                 ' payment raises cash once and its application then moves it to income; cash-basis
                 ' charges add no GL entries here. _accountingBasis holds the basis of the last
                 ' transaction in the loop.
-                If nTransTotal <> 0 And (_accountingBasis = AccountingBasis.Accrual Or mPostingCode.Type = PostingCodeTypes.GL Or mPostingCode.Type = PostingCodeTypes.Credit) Then
+                If nTransTotal <> 0 And (_accountingBasis = AccountingBasis.Accrual Or mPostingCode.Type = PostingCodeTypes.GL) Then
                     Dim objGL As GeneralLedgerEntry
                     objGL = New TelmeviaData.GeneralLedgerEntry
                     With objGL
-                        If bLoadedPos Or mPostingCode.Type = PostingCodeTypes.GL Or mPostingCode.Type = PostingCodeTypes.Credit Then .AccountID = mPostingCode.DebitGLAcctID Else .AccountID = mPostingCode.CreditGLAcctID
+                        If bLoadedPos Or mPostingCode.Type = PostingCodeTypes.GL Then .AccountID = mPostingCode.DebitGLAcctID Else .AccountID = mPostingCode.CreditGLAcctID
                         .Amount = nTransTotal
                         .CostCenterID = mCostCenterID
                         .PostingDate = mPostingDate
@@ -337,7 +337,7 @@ Public Class TransactionProcess
 
                     arE.Add(objGL)
                     objGL = New TelmeviaData.GeneralLedgerEntry
-                    If bLoadedPos Or mPostingCode.Type = PostingCodeTypes.GL Or mPostingCode.Type = PostingCodeTypes.Credit Then objGL.AccountID = mPostingCode.CreditGLAcctID Else objGL.AccountID = mPostingCode.DebitGLAcctID
+                    If bLoadedPos Or mPostingCode.Type = PostingCodeTypes.GL Then objGL.AccountID = mPostingCode.CreditGLAcctID Else objGL.AccountID = mPostingCode.DebitGLAcctID
                     objGL.Amount = nTransTotal
                     objGL.CostCenterID = mCostCenterID
                     objGL.PostingDate = mPostingDate
@@ -609,13 +609,13 @@ Public Class TransactionProcess
             'If we post negative amounts we want positive to cash and negative to AR on the credit side
             Dim arE As ArrayList = New ArrayList
             nTransTotal = Math.Abs(nTransTotal)
-            If nTransTotal <> 0 And (arBasis = AccountingBasis.Accrual Or mPostingCode.Type = PostingCodeTypes.GL Or mPostingCode.Type = PostingCodeTypes.Credit) Then
+            If nTransTotal <> 0 And (arBasis = AccountingBasis.Accrual Or mPostingCode.Type = PostingCodeTypes.GL) Then
                 Dim objGL As GeneralLedgerEntry
                 objGL = New TelmeviaData.GeneralLedgerEntry
                 With objGL
                     ' mIsReversal swaps the account and the side together, so the two legs always
                     ' take opposite accounts and opposite sides.
-                    If bLoadedPos Or mPostingCode.Type = PostingCodeTypes.GL Or mPostingCode.Type = PostingCodeTypes.Credit Then
+                    If bLoadedPos Or mPostingCode.Type = PostingCodeTypes.GL Then
                         .AccountID = IIf(mIsReversal = True, mPostingCode.CreditGLAcctID, mPostingCode.DebitGLAcctID)
                         .Debit = IIf(mIsReversal = True, True, False)
                     Else
@@ -636,7 +636,7 @@ Public Class TransactionProcess
                 objGL = New TelmeviaData.GeneralLedgerEntry
                 With objGL
 
-                    If bLoadedPos Or mPostingCode.Type = PostingCodeTypes.GL Or mPostingCode.Type = PostingCodeTypes.Credit Then
+                    If bLoadedPos Or mPostingCode.Type = PostingCodeTypes.GL Then
                         .AccountID = IIf(mIsReversal = True, mPostingCode.DebitGLAcctID, mPostingCode.CreditGLAcctID)
                         .Debit = IIf(mIsReversal = True, False, True)
                     Else
@@ -811,11 +811,11 @@ Public Class TransactionProcess
             ' If we post negative amounts we want positive to cash and negative to AR on the credit side
             Dim arE As ArrayList = New ArrayList
             nTransTotal = Math.Abs(nTransTotal)
-            If nTransTotal <> 0 And (arBasis = AccountingBasis.Accrual Or mPostingCode.Type = PostingCodeTypes.GL Or mPostingCode.Type = PostingCodeTypes.Credit) Then
+            If nTransTotal <> 0 And (arBasis = AccountingBasis.Accrual Or mPostingCode.Type = PostingCodeTypes.GL) Then
                 Dim objGL As GeneralLedgerEntry
                 objGL = New TelmeviaData.GeneralLedgerEntry
                 With objGL
-                    If bLoadedPos Or mPostingCode.Type = PostingCodeTypes.GL Or mPostingCode.Type = PostingCodeTypes.Credit Then
+                    If bLoadedPos Or mPostingCode.Type = PostingCodeTypes.GL Then
                         .AccountID = IIf(mIsReversal = True, mPostingCode.CreditGLAcctID, mPostingCode.DebitGLAcctID)
                         .Debit = IIf(mIsReversal = True, True, False)
                     Else
@@ -836,7 +836,7 @@ Public Class TransactionProcess
                 objGL = New TelmeviaData.GeneralLedgerEntry
                 With objGL
 
-                    If bLoadedPos Or mPostingCode.Type = PostingCodeTypes.GL Or mPostingCode.Type = PostingCodeTypes.Credit Then
+                    If bLoadedPos Or mPostingCode.Type = PostingCodeTypes.GL Then
                         .AccountID = IIf(mIsReversal = True, mPostingCode.DebitGLAcctID, mPostingCode.CreditGLAcctID)
                         .Debit = IIf(mIsReversal = True, False, True)
                     Else

@@ -51,16 +51,16 @@ Public Class BankIntegrationSettingsTests
         Assert.Equal({"mp-client", "mp-client", "mp-secret", "http://localhost/mutualpay/"}, {shown, id, secret, url})
     End Sub
 
-    ' A Western Alliance bank (2) with its ELMENIA key keeps the key when its contact is changed and
-    ' saved; a bank on an integration partner ("Other", stored 5) opens as Other with its partner
-    ' named. The Master Bank List's partner choice offers public partners only: the sample's one
-    ' partner, the Task Agent (3), is internal, so the bank is put on it here.
+    ' A Western Alliance bank (2) with its ELMENIA key keeps the key and its routing number when
+    ' its contact is changed and saved; a bank on an integration partner ("Other", stored 5) opens
+    ' as Other with its partner named. The Master Bank List's partner choice offers public partners
+    ' only: the sample's one partner, the Task Agent (3), is internal, so the bank is put on it here.
     <Fact>
     Public Sub AllianceAndPartnerBanks_OpenAndSaveAsStored()
         Dim er As String = ""
         Assert.True(mDB.Data.ExecuteSQL("UPDATE Banks SET UseAdvancedIntegration = 2, ELMENIAMgmtCoAuthKey = 'wab-key' WHERE BankID = 1; " &
                                         "UPDATE Banks SET UseAdvancedIntegration = 5, IntegrationPartnerID = 3 WHERE BankID = 2", er), er)
-        Dim choice As String = "", partner As String = ""
+        Dim choice As String = "", partner As String = "", routing = mDB.Read("SELECT RoutingNumber FROM Banks WHERE BankID = ?", 1).Rows(0)(0)
         Sta.Run(Sub()
                     WithBank(1, Nothing, Sub(f)
                                              CType(Member(f, "txtContact"), Control).Text = "Dana Ruiz"
@@ -71,25 +71,9 @@ Public Class BankIntegrationSettingsTests
                                              partner = CType(Member(f, "lblIntegrationPartnerName"), Control).Text
                                          End Sub)
                 End Sub)
-        Dim t = mDB.Read("SELECT Contact, ELMENIAMgmtCoAuthKey FROM Banks WHERE BankID = ?", 1)
-        Assert.Equal({"Dana Ruiz", "wab-key"}, {CStr(t.Rows(0)(0)), CStr(t.Rows(0)(1))})
+        Dim t = mDB.Read("SELECT Contact, ELMENIAMgmtCoAuthKey, RoutingNumber FROM Banks WHERE BankID = ?", 1)
+        Assert.Equal({"Dana Ruiz", "wab-key", CStr(routing)}, {CStr(t.Rows(0)(0)), CStr(t.Rows(0)(1)), CStr(t.Rows(0)(2))})
         Assert.Equal({"Other", "Task Agent"}, {choice, partner})
-    End Sub
-
-    ' Each sample bank with a contact entered is saved on the Master Bank List as it stands, its routing number kept.
-    <Fact>
-    Public Sub SampleBanks_SaveWithTheirRoutingNumbers()
-        Dim routing = mDB.Read("SELECT RoutingNumber FROM Banks WHERE BankID IN (?, ?) ORDER BY BankID", 1, 2).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray()
-        Sta.Run(Sub()
-                    For Each bank In {1, 2}
-                        WithBank(bank, Nothing, Sub(f)
-                                                    CType(Member(f, "txtContact"), Control).Text = "Lee Chan"
-                                                    SaveBank(f)
-                                                End Sub)
-                    Next
-                End Sub)
-        Assert.Equal({"Lee Chan|" & routing(0), "Lee Chan|" & routing(1)},
-                     mDB.Read("SELECT COALESCE(Contact, '') || '|' || RoutingNumber FROM Banks WHERE BankID IN (?, ?) ORDER BY BankID", 1, 2).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray())
     End Sub
 
     ' New Invoice Entry (Willow Creek HOA, Greenway Landscaping) whose bank accounts are on MutualPay

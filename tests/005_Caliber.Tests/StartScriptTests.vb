@@ -64,14 +64,18 @@ Public Class StartScriptTests
         Dim seen = IO.File.ReadAllLines(IO.Path.Combine(dir, "seen"))
         Assert.Equal(":64", seen(0))
         ' The program's data object as it starts, in the user's environment.
-        Dim config As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Dim config As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME"), pgsql As String = Environment.GetEnvironmentVariable("CALIBER_PGSQL")
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", IO.Path.Combine(dir, "config"))
         Environment.SetEnvironmentVariable("CALIBER_PGSQL", seen(1))
-        Dim data As New CaliberData.Data()
-        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", config)
-        SharedObjects.Globals.gUsr = New SharedObjects.Usr(0, AlmeVo.Enums.UserTypes.Employee, "manager", "Welcome1")
-        Dim er As String = ""
-        Assert.True(data.Login(er), er)
+        Try
+            Dim data As New CaliberData.Data()
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", config)
+            SharedObjects.Globals.gUsr = New SharedObjects.Usr(0, AlmeVo.Enums.UserTypes.Employee, "manager", "Welcome1")
+            Dim er As String = ""
+            Assert.True(data.Login(er), er)
+        Finally
+            Environment.SetEnvironmentVariable("CALIBER_PGSQL", pgsql)
+        End Try
         IO.Directory.Delete(dir, True)
     End Sub
 

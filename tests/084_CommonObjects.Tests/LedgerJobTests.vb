@@ -48,7 +48,7 @@ Public Class LedgerJobTests
         tp.ARTransactions.Add(rev)
         Assert.True(tp.PostBatchReversalAREnhanced(mData, er), er)
         Assert.Equal(rev.ID, Scalar("SELECT ARTransactionID FROM ARTransactions WHERE ReversalID = 1 AND Amount = -150 AND PostingDate = '2026-02-01'"))
-        Assert.Equal(1, Scalar("SELECT count(*) FROM ARTransactions WHERE ARTransactionID = 1 AND Reversed AND ReversalID = " & rev.ID))
+        Assert.Equal(1, CInt(mDB.Read("SELECT count(*) FROM ARTransactions WHERE ARTransactionID = 1 AND Reversed AND ReversalID = ?", rev.ID).Rows(0)(0)))
     End Sub
 
     ' The batch viewer's Reverse on a payment (ARTransaction.ReverseEntry, as ReverseItem runs it): Ana Silva's 100.00
