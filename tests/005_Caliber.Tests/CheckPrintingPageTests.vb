@@ -44,3 +44,62 @@ Public Class CheckPrintingPageTests
         Assert.Equal({"304x304"}, images.Select(Function(i) i(12) & "x" & i(13)).Distinct().ToArray())
     End Sub
 End Class
+
+' The AP payment view of a check printed as Pay Invoices prints one, to the default printer, the print queue of
+' services.sh (a run of its own, as above).
+<Trait("Needs", "services")>
+Public Class PrintedCheckViewTests
+    Implements IClassFixture(Of LocalDatabase), IClassFixture(Of StandInServices)
+
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase, queue As StandInServices)
+        mDB = db
+        Caliber.Globals.DT = mDB.Data
+        Common_Objects.Globals.DT = mDB.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(0, AlmeVo.Enums.UserTypes.Employee, "manager", "Welcome1")
+        Dim er As String = ""
+        Assert.True(mDB.Data.Login(er), er)
+        Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
+        Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+        Caliber.Globals.gCore.LoadStubs()
+    End Sub
+
+    ' Bright Spark Electric's BSE-2002 paid by check (the Invoice Viewer, filter Ready to Pay, BSE-2002 ticked; Make
+    ' Payments, the date and printer as offered): the check's picture takes its copy stamp and the invoice the check paid
+    ' is listed under Application of Payment.
+    <Fact>
+    Public Sub PaymentView_OfAPrintedCheck_ListsTheInvoiceItPaid()
+        Dim invoice As String = ""
+        Sta.Run(Sub()
+                    Caliber.Globals.gUserSettingsPath = IO.Path.GetTempPath()
+                    Caliber.Globals.fMain = New Caliber.frmMain()
+                    Using tv As New Caliber.frmDXMainTreeView(), host As New Form(), viewer As New Caliber.frmInvoiceViewer(),
+                          answering = Closer(Sub()
+                                                 For Each f In Application.OpenForms.OfType(Of Caliber.frmInvoicePayments)().Where(Function(d) d.Visible AndAlso d.Tag Is Nothing).ToArray()
+                                                     f.Tag = "paying"
+                                                     f.BeginInvoke(New Action(AddressOf f.btnMakePayments.PerformClick))
+                                                 Next
+                                                 Array.ForEach(Application.OpenForms.OfType(Of SharedObjects.frmSelectDate)().Where(Function(d) d.Visible).ToArray(), Sub(d) Click(d, "_btnSave"))
+                                                 Answer() ' the printer, messages: OK, Yes
+                                             End Sub)
+                        tv.uAdmin = New Caliber.ucAdmin() With {.fTV = tv}
+                        host.Controls.Add(tv.uAdmin)
+                        host.Show()
+                        GetType(Caliber.frmMain).GetProperty("mAdmin", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(Caliber.Globals.fMain, tv.uAdmin)
+                        tv.LoadControl()
+                        host.Controls.Add(viewer)
+                        viewer.bbcboFilters.EditValue = "Ready to Pay"
+                        viewer.bbRefresh.PerformClick()
+                        viewer.dgMain.AllRows.ForEach(Sub(r) viewer.dgMain.SetCellValue(r, viewer.colCheck.Index, CStr(CType(r.Tag, DataRow)("InvoiceNumber")) = "BSE-2002"))
+                        viewer.bbPayInvoices.PerformClick()
+                    End Using
+                    Using v As New AP.frmViewPayment(mDB.Data)
+                        v.LoadPayment(CInt(mDB.Read("SELECT a.PaymentID FROM AppliedPaymentsAP a JOIN Invoices i ON i.InvoiceID = a.InvoiceID WHERE i.InvoiceNumber = ?", "BSE-2002").Rows(0)(0)))
+                        v.Show()
+                        invoice = CStr(CType(Member(v, "dgMain"), DataGridView).Rows(0).Cells(0).Value)
+                    End Using
+                End Sub)
+        Assert.Equal("BSE-2002", invoice)
+    End Sub
+End Class

@@ -29,9 +29,18 @@ Public Class CouponBookPrintTests
     ' at its right lie on the page.
     <Fact>
     Public Sub CouponBook_DrawsEachCouponInItsSlot()
-        Dim er As String = ""
-        Assert.True(New Common_Objects.CouponSetting() With {.Name = "Book coupon", .IsDefault = True, .CouponDimensions = AlmeVo.Enums.CouponSizes.Small}.Save(er), er)
         Sta.Run(Sub()
+                    ' Coupon Layouts: <new>, named at its prompt; 6.0625 x 2.75, Default ticked; Save.
+                    Using layouts As New Caliber.frmCouponLayout(), namer = Answer(Sub(d)
+                                                                                      For Each box In d.Controls.OfType(Of TextBox)() : box.Text = "Book coupon" : Next
+                                                                                      Answer()
+                                                                                  End Sub)
+                        layouts.Show()
+                        layouts.cboCouponSettings.SelectedIndex = 0
+                        layouts.cboCoupDimensions.SelectedIndex = 0
+                        layouts.chkDefault.Checked = True
+                        layouts.btnSave.PerformClick()
+                    End Using
                     Caliber.Globals.fMain = New Caliber.frmMain()
                     Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(New Common_Objects.Client(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1) With {.ClientID = 1})
                     Caliber.Globals.gCore.CurrentUnitAccount = Common_Objects.CommonFunctions.LoadUnitAccount(1)

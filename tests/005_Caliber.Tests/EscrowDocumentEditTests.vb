@@ -31,21 +31,22 @@ Public Class EscrowDocumentEditTests
         Caliber.Globals.gCore = New DataCore.Core(db.Data)
         Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
         Caliber.Globals.gUserSettingsPath = StaticObjects.Classes.UnifiedUserSettingsPath.gUnifiedUserSettingsPath
+        IO.Directory.CreateDirectory(Caliber.Globals.gUserSettingsPath & "Templates")
     End Sub
 
-    ' A click where typing starts in Word's window (its top left), then keys, while the View/Edit dialog is up; then
-    ' Continue. The document the run delivers (the file it archives) holds the typed words.
+    ' An escrow document template made with Templates > New; a click where typing starts in Word's window (its top
+    ' left), then keys, while the View/Edit dialog is up; then Continue. The document the run delivers (the file it
+    ' archives) holds the typed words.
     <Fact>
     Public Sub EscrowDocument_TypedIntoWordWhileTheDialogWaits_IsDelivered()
-        Dim template As New Common_Objects.Template(SharedObjects.Globals.gUsr) With {.Name = "Escrow status letter", .Usage = 64, .IsRTF = True, .FileName = "Escrow status letter.rtf",
-            .RTF = "{\rtf1\ansi\deff0{\fonttbl{\f0 Arial;}}\f0\fs22 Escrow status for the home.\par }"}
-        Dim er As String = ""
-        Assert.True(template.Save(er), er)
-        Assert.True(template.SaveRTFToDatabase(er), er)
         Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(New Common_Objects.Client(Caliber.Globals.DT.ConnectionString, Caliber.Globals.DT.URL, Caliber.Globals.DT.ConnectionType, 1) With {.ClientID = 1, .Name = "Willow Creek HOA"})
         Caliber.Globals.gCore.CurrentUnit = New Common_Objects.Unit(2)
         Dim delivered As String = ""
         Sta.Run(Sub()
+                    Using t As New Caliber.frmTemplatesCE()
+                        t.Show()
+                        Assert.True(NewTemplateUsageTests.NewTemplate(t, "Escrow status letter", "Escrow Document"))
+                    End Using
                     Dim x = XOpenDisplay(Nothing), ticks As Integer = 0, typed As Boolean = False
                     Using f As New Caliber.frmOwnerAccounts(), user As New Timer With {.Interval = 300, .Enabled = True}
                         AddHandler user.Tick, Sub()

@@ -222,20 +222,4 @@ Public Class LedgerRequestsAndTaxFormTests
         Assert.Equal("Invoice Payments", CStr(mDB.Read("SELECT COALESCE(max(t.BatchType), '') FROM Batch b LEFT JOIN BatchTypes t ON t.BatchTypeID = b.BatchTypeID WHERE b.SupportingText = ?",
                                                        "Void and reissue of payment (PaymentID = " & paymentID & ")").Rows(0)(0)))
     End Sub
-
-    ' The AP payment view of a printed check (Bright Spark Electric's check 2001 with its check picture): the picture
-    ' takes its copy stamp and the invoice the check paid is listed under Application of Payment.
-    <Fact>
-    Public Sub PaymentView_OfAPrintedCheck_ListsTheInvoiceItPaid()
-        Dim paymentID = CInt(mDB.Read("SELECT PaymentID FROM Payments WHERE ClientID = 2 AND CheckNumber = '2001'").Rows(0)(0)), invoice As String = ""
-        mDB.Read("INSERT INTO PaymentImages (PaymentID, PageNumber, ImageType) VALUES (?, 1, ?) RETURNING PaymentImageID", paymentID, CInt(AlmeVo.Enums.PaymentImageTypes.Check))
-        Sta.Run(Sub()
-                    Using v As New AP.frmViewPayment(mDB.Data)
-                        v.LoadPayment(paymentID)
-                        v.Show()
-                        invoice = CStr(CType(Member(v, "dgMain"), DataGridView).Rows(0).Cells(0).Value)
-                    End Using
-                End Sub)
-        Assert.Equal("BSE-1990", invoice)
-    End Sub
 End Class

@@ -1,5 +1,6 @@
 Imports System.Drawing
 Imports System.Reflection
+Imports System.Windows.Forms
 Imports Xunit
 
 ' The group dashboard's Unit List colours each home by its open violations (the mode it starts in)
@@ -41,20 +42,42 @@ Public Class ViolationIndicatorTests
                 End Sub)
     End Sub
 
-    ' Home 1's lot as the plat mapper saves it: the group's plat map, showing all violations, fills it red, and
-    ' each Unit List row is painted in the colour the program gives it (white where it gives none).
+    ' Home 1's lot drawn in the Plat Mapper (the group's plat picture imported, home 1 chosen, Points, four corners clicked,
+    ' Save): the group's plat map, showing all violations, fills it red, and each Unit List row is painted in the
+    ' colour the program gives it (white where it gives none).
     <Fact>
     Public Sub GroupPlatMapAndUnitList_PaintTheHomesColours()
+        Dim picture = IO.Path.Combine(IO.Path.GetTempPath(), "group plat.png")
+        Using blank As New Bitmap(120, 80) : blank.Save(picture) : End Using
         Sta.Run(Sub()
                     Caliber.Globals.fMain = New Caliber.frmMain()
-                    Dim er As String = ""
-                    Dim home As New Common_Objects.Unit(1) With {.PolyData = "0|10,10|60,10|60,60|10,60"}
-                    Assert.True(home.SavePlatMap(er), er)
-                    Caliber.Globals.gCore.LoadStubs()
-                    Dim group = CType(Caliber.Globals.gCore.GetObjectFromID(DataCore.Core.MainObjectTypes.Group, 1), Common_Objects.Group)
-                    Assert.True(group.UploadPlatImage(New Bitmap(120, 80), er), er)
-                    Caliber.Globals.gCore.Units.LoadStubs(group, "")
-                    Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(group)
+                    ' As the tree's group node loads the group's homes and selects it.
+                    Dim selectGroup = Sub()
+                                          Caliber.Globals.gCore.LoadStubs()
+                                          Dim group = CType(Caliber.Globals.gCore.GetObjectFromID(DataCore.Core.MainObjectTypes.Group, 1), Common_Objects.Group)
+                                          Caliber.Globals.gCore.Units.LoadStubs(group, "")
+                                          Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(group)
+                                      End Sub
+                    selectGroup()
+                    Using mapper As New Caliber.frmDXPlatMapper(), answerer = Answer(Sub(d)
+                                                                                         If d.GetType().Name <> "DialogForm" Then Answer() : Return
+                                                                                         Dim dialog = Member(d, "owner")
+                                                                                         Field(Of Control)(dialog, "fileNameComboBox").Text = picture
+                                                                                         GetType(FileDialog).GetMethod("OnClickOpenSaveButton", Any).Invoke(dialog, {dialog, EventArgs.Empty})
+                                                                                     End Sub)
+                        mapper.Show()
+                        Click(mapper, "tsbImage")
+                        Dim homes = Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(mapper, "gvMain"), lot = Field(Of PictureBox)(mapper, "pbMain")
+                        homes.FocusedRowHandle = Enumerable.Range(0, homes.RowCount).First(Function(h) CType(homes.GetRow(h), Common_Objects.Unit).UnitID = 1)
+                        Click(mapper, "tsbPoints")
+                        Click(mapper, "tsbStart")
+                        For Each corner In {New Point(10, 10), New Point(60, 10), New Point(60, 60), New Point(10, 60)}
+                            GetType(Control).GetMethod("OnMouseClick", Any).Invoke(lot, {New MouseEventArgs(MouseButtons.Left, 1, corner.X, corner.Y, 0)})
+                        Next
+                        Click(mapper, "tsbEnd")
+                        Click(mapper, "tsbSave")
+                    End Using
+                    selectGroup()
                     Using plat As New Caliber.frmDXPlatMap()
                         plat.LoadForm()
                         plat.ChangeToggleState(AlmeVo.Enums.ToggleStates.Aggregate)
