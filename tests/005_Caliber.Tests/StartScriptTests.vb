@@ -64,6 +64,7 @@ Public Class StartScriptTests
         Dim seen = IO.File.ReadAllLines(IO.Path.Combine(dir, "seen"))
         Assert.Equal(":64", seen(0))
         ' The program's data object as it starts, in the user's environment.
+        If Not LoggingService.LogService.IsInitialized Then LoggingService.LogService.InitSerilog("test", Function(k) Nothing)
         Dim config As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME"), pgsql As String = Environment.GetEnvironmentVariable("CALIBER_PGSQL")
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", IO.Path.Combine(dir, "config"))
         Environment.SetEnvironmentVariable("CALIBER_PGSQL", seen(1))
