@@ -224,6 +224,8 @@ Partial Public Class frmBillingPreviewDX
                     If TypeOf node.Tag Is BillingRecord Then
                         If CType(node.Tag, BillingRecord).BillingRecordID = brID Then
                             node.Checked = True
+                            ' A tick set in code raises no user change, so the record's rows are added as a user's tick adds them.
+                            tvMain_NodeChanged(tvMain, New DevExpress.XtraTreeList.NodeChangedEventArgs(node, DevExpress.XtraTreeList.NodeChangeTypeEnum.User1))
                             Exit For
                         End If
                     End If

@@ -79,7 +79,7 @@ Partial Public Class frmBillingPreviewDX
             If [oN] IsNot Nothing Then
                 If TypeOf [oN].Tag Is DataItemObject Then
                     Dim dObj As DataItemObject = CType([oN].Tag, DataItemObject)
-                    If dObj.DataItemType = DataItemObject.DataItemTypes.UNIT Then  'Unit (Property)
+                    If dObj.DataItemType = DataItemObject.DataItemTypes.Client Then  'Client (association)
                         bNodeEnabled = True
                         cClient = New Client(dObj.MyDataRow, Globals.DT.ConnectionString, Globals.DT.URL,
                                                 Globals.DT.ConnectionType, SharedObjects.Globals.gUsr.RefID, False)
@@ -92,9 +92,8 @@ Partial Public Class frmBillingPreviewDX
                     'New code to call from billing record node
                     Dim bBillingRecord As BillingRecord = CType([oN].Tag, BillingRecord)
                     Dim fBR As New frmBillingRecord
-                    ' A billing record node must sit under a client node. Any other parent tag
-                    ' makes this cast throw.
-                    cClient = CType([oN].ParentNode.Tag, Client)
+                    ' A billing record node sits under its client's node, which holds the client's row.
+                    cClient = New Client(CType([oN].ParentNode.Tag, DataItemObject).MyDataRow, Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr.RefID, False)
 
                     'Fake out frmBR when calling from one time preview
                     fBR.pnlBR1.Enabled = False  'Billing Pmts.. (ok 2/20/13)
@@ -293,18 +292,18 @@ Partial Public Class frmBillingPreviewDX
         End Try
     End Sub
 
-    Private Sub ContextMenuStrip1_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip1.Opening
+    Private Sub ContextMenuStrip1_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip2.Opening
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodInfo.GetCurrentMethod(), "AR.Billing Preview", New Object() {sender, e}, False)
         Dim sw = System.Diagnostics.Stopwatch.StartNew()
         Try
             Dim [oN] As DevExpress.XtraTreeList.Nodes.TreeListNode = tvMain.SelectedNode
-            ' The menu is cancelled by default. It opens only for unit, client or billing record
-            ' nodes, the same node kinds that CreateOneTimeBillingRecord acts on.
+            ' The menu is cancelled by default. It opens only for client or billing record nodes,
+            ' the same node kinds that CreateOneTimeBillingRecord acts on.
             e.Cancel = True
             If [oN] IsNot Nothing Then
                 If TypeOf [oN].Tag Is DataItemObject Then
                     Dim dObj As DataItemObject = CType([oN].Tag, DataItemObject)
-                    If dObj.DataItemType = DataItemObject.DataItemTypes.UNIT Then
+                    If dObj.DataItemType = DataItemObject.DataItemTypes.Client Then
                         e.Cancel = False
                         Exit Sub
                     End If

@@ -405,6 +405,7 @@ Partial Class frmBillingPreviewDX
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.tvMain.Columns.AddRange(New DevExpress.XtraTreeList.Columns.TreeListColumn() {Me.colDisplayName})
+        Me.tvMain.ContextMenuStrip = Me.ContextMenuStrip2
         Me.tvMain.Location = New System.Drawing.Point(0, 0)
         Me.tvMain.Name = "tvMain"
         Me.tvMain.OptionsBehavior.AllowRecursiveNodeChecking = True

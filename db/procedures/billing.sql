@@ -544,6 +544,23 @@ RETURNS integer LANGUAGE sql AS $$
   SELECT count(*)::integer FROM BillingRuns WHERE BillingRecordID = p_BillingRecordID AND PostingDate::date = p_PostingDate::date;
 $$;
 
+-- frmBillingRecord (a saved record): "SELECT dbo.[GetBillingRecordEligibility] (brID, frequency, postingDay, start, end, today, 0)"
+-- (scalar) -> the run date the record is due for and has not run on: of its posting dates (the posting day, a short month's
+-- last day for a day it lacks, of each period of the frequency from the start month), the last on or before today, else the
+-- first after it, that lies from start to end with no run (GetBillingRunCount); null when neither does. The 0 is not read.
+CREATE OR REPLACE FUNCTION GetBillingRecordEligibility(p_BillingRecordID integer, p_Frequency integer, p_PostingDay integer,
+                                                       p_StartDate timestamp, p_EndDate timestamp, p_Today timestamp, p_Flag integer)
+RETURNS timestamp LANGUAGE sql AS $$
+  WITH p AS (
+    SELECT (m + make_interval(days => LEAST(GREATEST(COALESCE(p_PostingDay, 1), 1),
+              EXTRACT(day FROM m + interval '1 month' - interval '1 day')::integer) - 1))::date AS d
+    FROM generate_series(date_trunc('month', p_StartDate), date_trunc('month', GREATEST(p_StartDate, p_Today)) + interval '1 year',
+                         make_interval(months => CASE p_Frequency WHEN 1 THEN 3 WHEN 2 THEN 6 WHEN 3 THEN 12 WHEN 5 THEN 4 ELSE 1 END)) m)
+  SELECT c.d::timestamp FROM (SELECT 1 AS o, max(d) AS d FROM p WHERE d <= p_Today::date UNION ALL SELECT 2, min(d) FROM p WHERE d > p_Today::date) c
+  WHERE c.d BETWEEN p_StartDate::date AND p_EndDate::date AND GetBillingRunCount(p_BillingRecordID, c.d) = 0
+  ORDER BY c.o LIMIT 1;
+$$;
+
 -- frmBillingEntry, frmBilling, frmSelectARParameters: "EXEC LoadGroupsShortByClientID clientID" -> the client's groups (names and codes).
 CREATE OR REPLACE FUNCTION LoadGroupsShortByClientID(p_ClientID integer)
 RETURNS TABLE (GroupID integer, ClientID integer, GroupName varchar, GroupCode varchar, ParentID integer, ParentType integer, Inactive boolean)
@@ -1330,7 +1347,7 @@ $$;
 
 -- "[LoadUnitBillingRecordItemFieldsBulk]" (@ClientIDs) -> "BRIF": LoadUnitBillingRecordItemFields of each client, with its ClientID.
 CREATE OR REPLACE FUNCTION LoadUnitBillingRecordItemFieldsBulk(p_ClientIDs integer[]) RETURNS TABLE (ClientID integer, UnitID integer,
-  BillableSQFT integer, BillingValue numeric, PercentOwnership numeric, PercentOther numeric, ParameterID integer, ParameterValue numeric)
+  BillableSQFT integer, BillingValue numeric, PercentOwnership numeric, PercentOther numeric, ParameterID integer, Parameter varchar, ParameterValue numeric)
 LANGUAGE sql STABLE AS $$
   SELECT c.id, f.* FROM (SELECT DISTINCT x AS id FROM unnest($1) x) c CROSS JOIN LATERAL LoadUnitBillingRecordItemFields(c.id) f
 $$;

@@ -3489,12 +3489,12 @@ LANGUAGE sql STABLE AS $$
   SELECT * FROM LoadBillingRecordTransactionItems($1, $2, $3, NULL, 0, $4, 0)
 $$;
 
--- BillingRecord: "EXEC LoadUnitBillingRecordItemFields <ClientID>" -> each home's billing values, with its unit billing parameters (ParameterID, ParameterValue).
+-- BillingRecord: "EXEC LoadUnitBillingRecordItemFields <ClientID>" -> each home's billing values, with its unit billing parameters (ParameterID, Parameter, ParameterValue).
 CREATE OR REPLACE FUNCTION LoadUnitBillingRecordItemFields(p_ClientID integer) RETURNS TABLE (UnitID integer, BillableSQFT integer, BillingValue numeric,
-  PercentOwnership numeric, PercentOther numeric, ParameterID integer, ParameterValue numeric)
+  PercentOwnership numeric, PercentOther numeric, ParameterID integer, Parameter varchar, ParameterValue numeric)
 LANGUAGE sql STABLE AS $$
-  SELECT u.UnitID, u.BillableSQFT, u.BillingValue, u.PercentOwnership, u.PercentOther, d.ParameterID, d.ParameterValue
-  FROM Units u LEFT JOIN UnitBillingParameterDetails d ON d.UnitID = u.UnitID
+  SELECT u.UnitID, u.BillableSQFT, u.BillingValue, u.PercentOwnership, u.PercentOther, d.ParameterID, p.Parameter::varchar, d.ParameterValue
+  FROM Units u LEFT JOIN UnitBillingParameterDetails d ON d.UnitID = u.UnitID LEFT JOIN UnitBillingParameters p ON p.ParameterID = d.ParameterID
   WHERE u.ClientID = $1 AND NOT u.IsDeleted ORDER BY u.UnitID, d.ParameterID
 $$;
 

@@ -16,6 +16,7 @@ Public Class BillingJobTests2
         SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
         Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
         Caliber.Globals.gCore = New DataCore.Core(mDB.Data)
+        Caliber.Globals.gDepositSettings = New Common_Objects.DepositSettings()
     End Sub
 
     Private Sub Exec(sql As String)
@@ -67,6 +68,75 @@ Public Class BillingJobTests2
                         Assert.Equal(#2/1/2099#, records("Run"))
                     End Using
                 End Sub)
+    End Sub
+
+    ' Billing record (frmBillingRecord): New > Select All bills each home of the association; the record
+    ' saved and opened again is eligible on its first posting day, which it has not run on, and its
+    ' preview lists a charge for each home.
+    <Fact>
+    Public Sub BillingRecord_ForAllHomes_SavedAndEditedIsEligible_AndPreviewsEachHome()
+        Exec("DELETE FROM BillingRuns; DELETE FROM BillingRecordItems; DELETE FROM BillingRecords")
+        SharedObjects.Globals.gUsr.AddProp("Manage Billing Records")
+        Dim client As New Common_Objects.Client(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1) With {.ClientID = 1}
+        Dim firstPost As Date = If(Today.Day = 1, Today, New Date(Today.Year, Today.Month, 1).AddMonths(1))
+        Dim previewed As Integer = -1
+        Sta.Run(Sub()
+                    Using closer As New Windows.Forms.Timer With {.Interval = 300, .Enabled = True}, f As New Caliber.frmBillingRecord()
+                        AddHandler closer.Tick, Sub()
+                                                    For Each m In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(d) d.Modal).ToList()
+                                                        If TypeOf m Is Caliber.frmBillingPreviewDX Then previewed = CType(Member(m, "dgMain"), ControlsLib.DJDataGridView).AllRows.Count
+                                                        m.Close()
+                                                    Next
+                                                End Sub
+                        f.LoadForm(client, Nothing)
+                        f.Show()
+                        Click(f, "bbiSelectAll")
+                        Member(f, "txtName").Text = "Monthly Dues"
+                        Member(f, "cboPostingCodes").Text = "ASMT"
+                        Member(f, "cboTransactionAccounts").Text = "Assessments"
+                        Member(f, "txtAmount").Text = "125"
+                        Click(f, "btnSave")
+                        Using edit As New Caliber.frmBillingRecord()
+                            edit.LoadForm(client, CType(Member(f, "mCurBR"), Common_Objects.BillingRecord))
+                            Assert.Equal(3, CType(Member(edit, "dgMain"), Windows.Forms.DataGridView).Rows.Count)
+                            Assert.Equal(firstPost.ToShortDateString(), Member(edit, "lblNextPostingDate").Text)
+                            Assert.True(CBool(Member(edit, "bIsEligible")))
+                            edit.Show()
+                            Click(edit, "bbiPreview")
+                        End Using
+                    End Using
+                End Sub)
+        Assert.Equal(3, previewed)
+    End Sub
+
+    ' Billing preview: Create One-Time Billing Record, in the tree's menu on the association's node and on
+    ' a billing record's node under it, opens the billing record dialog for the association.
+    <Fact>
+    Public Sub BillingPreview_OneTimeRecord_OpensFromTheAssociationAndFromItsBillingRecord()
+        Exec("DELETE FROM BillingRuns; DELETE FROM BillingRecords;" &
+             "INSERT INTO BillingRecords (ClientID, Name, PostingCodeID, Amount, CalcType, PostingDay, Frequency, StartDate, EndDate) VALUES " &
+             "(1, 'Monthly Dues', 1, 150, 0, 1, 0, '2020-01-01', '2099-12-31')")
+        Dim opened As New List(Of Integer)
+        Sta.Run(Sub()
+                    Using closer As New Windows.Forms.Timer With {.Interval = 300, .Enabled = True}, f As New Caliber.frmBillingPreviewDX(True, 600, 800, False)
+                        AddHandler closer.Tick, Sub()
+                                                    For Each d In Windows.Forms.Application.OpenForms.OfType(Of Caliber.frmBillingRecord)().ToList()
+                                                        opened.Add(CType(Member(d, "mCurClient"), Common_Objects.Client).ClientID) : d.Close()
+                                                    Next
+                                                End Sub
+                        f.LoadForm()
+                        f.Show()
+                        Dim tree = CType(Member(f, "_tvMain"), DevExpress.XtraTreeList.TreeList)
+                        Dim record = Nodes(tree).Single(Function(n) TypeOf n.Tag Is Common_Objects.BillingRecord)
+                        For Each node In {record.ParentNode, record}
+                            tree.FocusedNode = node
+                            tree.ContextMenuStrip.Show(tree, Drawing.Point.Empty)
+                            Assert.True(tree.ContextMenuStrip.Visible)
+                            Click(f, "CreateOneTimeBillingRecordToolStripMenuItem")
+                        Next
+                    End Using
+                End Sub)
+        Assert.Equal({1, 1}, opened)
     End Sub
 
     ' Statements (StatementDataLoader): the period is read in slices; the lines keep the balance
