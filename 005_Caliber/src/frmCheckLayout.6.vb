@@ -117,12 +117,13 @@ Partial Public Class frmCheckLayout
             DrawCheck(True)
             DrawStub(True)
         End If
-        e.Graphics.DrawImage(bmpStub, iCheckL, iStubT)
+        Dim stubSize As New Drawing.SizeF(bmpStub.Width * 100.0F / bmpStub.HorizontalResolution, bmpStub.Height * 100.0F / bmpStub.VerticalResolution)
+        e.Graphics.DrawImage(bmpStub, iCheckL, iStubT, stubSize.Width, stubSize.Height)
 
-        e.Graphics.DrawImage(bmpStub, iCheckL, iStubB)
+        e.Graphics.DrawImage(bmpStub, iCheckL, iStubB, stubSize.Width, stubSize.Height)
 
         ' The check is drawn last, so it covers the stubs wherever they overlap.
-        e.Graphics.DrawImage(bmpCheck, iCheckL, iCheckT)
+        e.Graphics.DrawImage(bmpCheck, iCheckL, iCheckT, bmpCheck.Width * 100.0F / bmpCheck.HorizontalResolution, bmpCheck.Height * 100.0F / bmpCheck.VerticalResolution)
     End Sub
 
     Private Sub Checkbox_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkLogo.CheckedChanged, chkName.CheckedChanged, chkPhone.CheckedChanged, chkUpperSig.CheckedChanged, chkLowerSigLine.CheckedChanged, chkUpperSigLine.CheckedChanged, chkJustifyCenter.CheckedChanged, chkShowAmount.CheckedChanged, chkMemo.CheckedChanged, chkPayeeUpperCase.CheckedChanged, chkLowerSig.CheckedChanged, chkAddress.CheckedChanged, nudRALeft.ValueChanged, nudRATop.ValueChanged, chkVoidAfter.CheckedChanged
@@ -208,7 +209,7 @@ Partial Public Class frmCheckLayout
 
     Private Sub nudMICRSkew_ValueChanged(sender As System.Object, e As System.EventArgs) Handles nudMICRSkew.ValueChanged
         ' The skew changes the check bitmap's DPI, which sets its printed size because
-        ' doc_PrintPage draws it without a target size. A skew of 4 gives 300 DPI, so the image
+        ' doc_PrintPage draws it at its pixels over its DPI. A skew of 4 gives 300 DPI, so the image
         ' prints slightly larger than at skew 0 (304 DPI).
         res = Convert.ToInt32(304 - nudMICRSkew.Value)
         ' This can fire from LoadPrinterSetting during form load, before the first check bitmap

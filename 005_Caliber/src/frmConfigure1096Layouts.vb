@@ -123,7 +123,7 @@ Public Class frmConfigure1096Layouts
 
 
             '===========PRINT=========
-            e.Graphics.DrawImage(mCurr1096.kc, xPosReceipt, yPos)
+            e.Graphics.DrawImage(mCurr1096.kc, xPosReceipt, yPos, mCurr1096.kc.Width * 100.0F / mCurr1096.kc.HorizontalResolution, mCurr1096.kc.Height * 100.0F / mCurr1096.kc.VerticalResolution)
         Catch ex As System.Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
             Throw

@@ -245,7 +245,7 @@ Partial Public Class frmMCBTransactionAccount
         e.PageSettings.Margins = New Margins(0, 0, 0, 0)
 
         For Each po As SharedObjects.PrintOutObject In mArPrintOut
-            e.Graphics.DrawImage(po.BMP, po.DestRect.X, po.DestRect.Y)
+            e.Graphics.DrawImage(po.BMP, po.DestRect.X, po.DestRect.Y, po.BMP.Width * 100.0F / po.BMP.HorizontalResolution, po.BMP.Height * 100.0F / po.BMP.VerticalResolution)
             e.Graphics.DrawImage(po.BMP, po.DestRect, New RectangleF(0, 0, po.BMP.Width, po.BMP.Height), GraphicsUnit.Pixel)
         Next
         ' Clears the list after the page is drawn, so the next print job starts empty.

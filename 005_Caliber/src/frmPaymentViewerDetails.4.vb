@@ -250,9 +250,10 @@ Partial Public Class frmPaymentViewerDetails
             iMarginLeft = iMarginLeft - (DY * 1.25)
             iMarginBottom = iMarginBottom - (DY * 1.25)
 
-            e.Graphics.DrawImage(bCheck, DX, iMarginTop)
-            e.Graphics.DrawImage(bStub, DX, iMarginLeft)
-            e.Graphics.DrawImage(bStub, DX, iMarginBottom)
+            e.Graphics.DrawImage(bCheck, DX, iMarginTop, bCheck.Width * 100.0F / bCheck.HorizontalResolution, bCheck.Height * 100.0F / bCheck.VerticalResolution)
+            Dim stubSize As New SizeF(bStub.Width * 100.0F / bStub.HorizontalResolution, bStub.Height * 100.0F / bStub.VerticalResolution)
+            e.Graphics.DrawImage(bStub, DX, iMarginLeft, stubSize.Width, stubSize.Height)
+            e.Graphics.DrawImage(bStub, DX, iMarginBottom, stubSize.Width, stubSize.Height)
 
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(GetType(frmPaymentViewerDetails).GetMethod("doc_PrintPage", BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {GetType(Object), GetType(PrintPageEventArgs)}, Nothing), ex)

@@ -202,7 +202,7 @@ theString:
             ' from the page edge.
             e.PageSettings.Margins = New System.Drawing.Printing.Margins(0, 0, 0, 0)
             For Each pobj As SharedObjects.PrintOutObject In mArPrintOut
-                e.Graphics.DrawImage(pobj.BMP, pobj.DestRect.X, pobj.DestRect.Y)
+                e.Graphics.DrawImage(pobj.BMP, pobj.DestRect.X, pobj.DestRect.Y, pobj.BMP.Width * 100.0F / pobj.BMP.HorizontalResolution, pobj.BMP.Height * 100.0F / pobj.BMP.VerticalResolution)
                 e.Graphics.DrawImage(pobj.BMP, pobj.DestRect, New RectangleF(0, 0, pobj.BMP.Width, pobj.BMP.Height), GraphicsUnit.Pixel)
             Next
             ' The list is emptied after drawing so the same images are not printed again by a

@@ -212,7 +212,7 @@ Public Class frmStatementLayouts
 
 		' This prints whatever bitmap DrawCoupon last built. The paper path does not redraw before
 		' printing.
-		e.Graphics.DrawImage(bmpCoupon, iLeft, iTop)
+		e.Graphics.DrawImage(bmpCoupon, iLeft, iTop, bmpCoupon.Width * 100.0F / bmpCoupon.HorizontalResolution, bmpCoupon.Height * 100.0F / bmpCoupon.VerticalResolution)
 	End Sub
 
 	Private Sub DrawCoupon(Optional bTestPDF As Boolean = False)

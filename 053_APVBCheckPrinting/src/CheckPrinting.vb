@@ -638,9 +638,10 @@ Public Class CheckPrinting
         stubYBottom2 = CInt(stubYBottom2 - iUpDown * 1.25)
 
         ' Both stub slots draw the same stub image.
-        e.Graphics.DrawImage(curPage.Stub.Image, curX2, stubYBottom1)
-        e.Graphics.DrawImage(curPage.Stub.Image, curX2, stubYBottom2)
-        e.Graphics.DrawImage(curPage.Check.Image, curX2, curY2)
+        Dim stubSize As New Drawing.SizeF(curPage.Stub.Image.Width * 100.0F / curPage.Stub.Image.HorizontalResolution, curPage.Stub.Image.Height * 100.0F / curPage.Stub.Image.VerticalResolution)
+        e.Graphics.DrawImage(curPage.Stub.Image, curX2, stubYBottom1, stubSize.Width, stubSize.Height)
+        e.Graphics.DrawImage(curPage.Stub.Image, curX2, stubYBottom2, stubSize.Width, stubSize.Height)
+        e.Graphics.DrawImage(curPage.Check.Image, curX2, curY2, curPage.Check.Image.Width * 100.0F / curPage.Check.Image.HorizontalResolution, curPage.Check.Image.Height * 100.0F / curPage.Check.Image.VerticalResolution)
     End Sub
 
     ''' <summary>

@@ -449,9 +449,10 @@ Public Class frmCDViewPayment
         cBottomMargin = cBottomMargin - ((adjUpDown) * fudgeFactor)
 
 
-        e.Graphics.DrawImage(pbCheckCurrent, stubLRAdj, cTopMargin)
-        e.Graphics.DrawImage(pbStubCurrent, stubLRAdj, cLeftMargin)
-        e.Graphics.DrawImage(pbStubCurrent, stubLRAdj, cBottomMargin)
+        e.Graphics.DrawImage(pbCheckCurrent, stubLRAdj, cTopMargin, pbCheckCurrent.Width * 100.0F / pbCheckCurrent.HorizontalResolution, pbCheckCurrent.Height * 100.0F / pbCheckCurrent.VerticalResolution)
+        Dim stubSize As New Drawing.SizeF(pbStubCurrent.Width * 100.0F / pbStubCurrent.HorizontalResolution, pbStubCurrent.Height * 100.0F / pbStubCurrent.VerticalResolution)
+        e.Graphics.DrawImage(pbStubCurrent, stubLRAdj, cLeftMargin, stubSize.Width, stubSize.Height)
+        e.Graphics.DrawImage(pbStubCurrent, stubLRAdj, cBottomMargin, stubSize.Width, stubSize.Height)
 
     End Sub
 

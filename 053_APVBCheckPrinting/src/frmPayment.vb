@@ -600,9 +600,10 @@ Public Class frmPayment
         topY = topY - (tPosX * 1.25)
         botY = botY - (tPosX * 1.25)
 
-        e.Graphics.DrawImage(Me.bmpCheck, X, Y)
-        e.Graphics.DrawImage(Me.bmpStub, X, topY)
-        e.Graphics.DrawImage(Me.bmpStub, X, botY)
+        e.Graphics.DrawImage(Me.bmpCheck, X, Y, Me.bmpCheck.Width * 100.0F / Me.bmpCheck.HorizontalResolution, Me.bmpCheck.Height * 100.0F / Me.bmpCheck.VerticalResolution)
+        Dim stubSize As New SizeF(Me.bmpStub.Width * 100.0F / Me.bmpStub.HorizontalResolution, Me.bmpStub.Height * 100.0F / Me.bmpStub.VerticalResolution)
+        e.Graphics.DrawImage(Me.bmpStub, X, topY, stubSize.Width, stubSize.Height)
+        e.Graphics.DrawImage(Me.bmpStub, X, botY, stubSize.Width, stubSize.Height)
 
     End Sub
 

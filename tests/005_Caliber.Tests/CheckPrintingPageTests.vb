@@ -25,22 +25,66 @@ Public Class CheckPrintingPageTests
     Public Sub Check_PrintsEachPictureAtItsResolution()
         Sta.Run(Sub()
                     Using answerer As New Timer With {.Interval = 300, .Enabled = True}
-                        AddHandler answerer.Tick, Sub()
-                                                      For Each m In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToArray()
-                                                          m.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "OK")?.PerformClick()
-                                                      Next
-                                                  End Sub
-                        Dim d As CaliberData.Data = mDB.Data
-                        Dim p As New APClasses.Payment(mDB.Read("EXEC LoadPayment ?", mDB.Read("SELECT PaymentID FROM Payments WHERE CheckNumber = ? AND ClientID = ?", "2001", 2).Rows(0)(0)).Rows(0), d.ConnectionString, d.URL, d.ConnectionType, 1)
-                        p.Invoices.Add(New APClasses.Invoice(mDB.Read("EXEC LoadInvoicesLinkedToPayment ?", p.PaymentID).Rows(0), d.ConnectionString, d.URL, d.ConnectionType, 1))
-                        Dim client As New APClasses.ClientAccountCollection(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.ClientID = p.ClientID, .APBasis = p.APBasis}
-                        Dim account As New APClasses.AccountPaymentCollection(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.ClientID = p.ClientID, .AccountID1 = p.PaymentGLAccountID1}
-                        Assert.True(New APClasses.CheckPrinting(False, False, d.ConnectionString, d.URL, d.ConnectionType, 1).PrintCheck(p, account, client, False, "Invoice # BSE-1990", New PrintDialog()))
+                        AddHandler answerer.Tick, Sub() AnswerOK()
+                        PrintCheck2001(False)
                     End Using
                 End Sub)
+        AssertPrintedAt304()
+    End Sub
+
+    ' Payment Viewer > Select > Print Copy: the copy of check 2001 (its pictures stored as the payments window stores
+    ' them) prints its check and stubs at their size too.
+    <Fact>
+    Public Sub PrintCopy_PrintsEachPictureAtItsResolution()
+        Sta.Run(Sub()
+                    Using f As New Caliber.frmPaymentViewer(), answerer As New Timer With {.Interval = 300, .Enabled = True}
+                        Dim copied As Boolean = False
+                        AddHandler answerer.Tick, Sub()
+                                                      AnswerOK()
+                                                      Dim v = Application.OpenForms.OfType(Of Caliber.frmPaymentViewerDetails)().FirstOrDefault(Function(x) x.Visible)
+                                                      If v Is Nothing OrElse copied Then Return
+                                                      copied = True
+                                                      v.BeginInvoke(Sub()
+                                                                        v.btnPrintCopy.PerformClick()
+                                                                        v.Close()
+                                                                    End Sub)
+                                                  End Sub
+                        PrintCheck2001(True)
+                        f.Show()
+                        f.chkCAll.Checked = True
+                        f.rdAll.Checked = True
+                        f.btnRefresh.PerformClick()
+                        f.dgMain.ClearSelection()
+                        f.dgMain.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CType(r.Tag, APClasses.Payment).CheckNumber = "2001").Selected = True
+                        f.btnSelect.PerformClick()
+                    End Using
+                End Sub)
+        AssertPrintedAt304()
+    End Sub
+
+    ' Check 2001 of Harbor View Rentals for its invoice, printed or (silent) only drawn and stored.
+    Private Sub PrintCheck2001(silent As Boolean)
+        Dim d As CaliberData.Data = mDB.Data
+        Dim p As New APClasses.Payment(mDB.Read("EXEC LoadPayment ?", mDB.Read("SELECT PaymentID FROM Payments WHERE CheckNumber = ? AND ClientID = ?", "2001", 2).Rows(0)(0)).Rows(0), d.ConnectionString, d.URL, d.ConnectionType, 1)
+        p.Invoices.Add(New APClasses.Invoice(mDB.Read("EXEC LoadInvoicesLinkedToPayment ?", p.PaymentID).Rows(0), d.ConnectionString, d.URL, d.ConnectionType, 1))
+        Dim client As New APClasses.ClientAccountCollection(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.ClientID = p.ClientID, .APBasis = p.APBasis}
+        Dim account As New APClasses.AccountPaymentCollection(d.ConnectionString, d.URL, d.ConnectionType, 1) With {.ClientID = p.ClientID, .AccountID1 = p.PaymentGLAccountID1}
+        Assert.True(New APClasses.CheckPrinting(False, False, d.ConnectionString, d.URL, d.ConnectionType, 1).PrintCheck(p, account, client, silent, "Invoice # BSE-1990", New PrintDialog()))
+    End Sub
+
+    ' A message: OK; the print dialog: its accept button (the queue chosen: the default printer).
+    Private Shared Sub AnswerOK()
+        For Each m In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToArray()
+            If m.AcceptButton IsNot Nothing Then m.AcceptButton.PerformClick() : Continue For
+            m.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "OK")?.PerformClick()
+        Next
+    End Sub
+
+    ' The one page printed holds pictures at 304 dots an inch only (pdfimages -list columns: page num type width
+    ' height ... object ID x-ppi y-ppi); it is then taken off the queue.
+    Private Sub AssertPrintedAt304()
         Dim pdf = Assert.Single(StandInServices.WaitFor(Function() mQueue.Printed, 1))
-        Dim images = StandInServices.ImageList(pdf)
-        ' Columns: page num type width height ... object ID x-ppi y-ppi.
-        Assert.Equal({"304x304"}, images.Select(Function(i) i(12) & "x" & i(13)).Distinct().ToArray())
+        Assert.Equal({"304x304"}, StandInServices.ImageList(pdf).Select(Function(i) i(12) & "x" & i(13)).Distinct().ToArray())
+        IO.File.Delete(pdf)
     End Sub
 End Class

@@ -140,8 +140,8 @@ Public Class PrintQueueTests
                 End Sub)
     End Sub
 
-    ' Check Layouts > Test Print: the layout form lists the queue as the default printer, and the test check lands
-    ' as a one-page PDF holding the drawn check.
+    ' Check Layouts > Print Alignment Test: the layout form lists the queue as the default printer, and the test check
+    ' lands as a one-page PDF holding the drawn check and stubs at their own resolution, 304 dots an inch.
     <Fact>
     Public Sub CheckLayoutTestPrint_LandsAsAPdf()
         Sta.Run(Sub()
@@ -154,7 +154,7 @@ Public Class PrintQueueTests
                 End Sub)
         Dim pdf = Assert.Single(StandInServices.WaitFor(Function() mQueue.Printed, 1))
         Assert.Equal(1, StandInServices.Pages(pdf))
-        Assert.True(StandInServices.Images(pdf) >= 1)
+        Assert.Equal({"304x304"}, StandInServices.ImageList(pdf).Select(Function(i) i(12) & "x" & i(13)).Distinct().ToArray())
     End Sub
 
 End Class
