@@ -48,13 +48,10 @@ Public Class StandInServices
         Return files()
     End Function
 
-    ' The number of pages of a PDF file and whether they hold a picture (pdfinfo, pdfimages).
+    ' The number of pages of a PDF file (pdfinfo).
     Public Shared Function Pages(pdf As String) As Integer
         Dim line = Tool("pdfinfo", pdf).Split({vbLf}, StringSplitOptions.None).First(Function(l) l.StartsWith("Pages:"))
         Return CInt(line.Substring(6).Trim())
-    End Function
-    Public Shared Function Images(pdf As String) As Integer
-        Return ImageList(pdf).Length
     End Function
     ' The pictures of a PDF file, a row of columns each (pdfimages -list: page num type width height color comp bpc enc
     ' interp object ID x-ppi y-ppi ...).
