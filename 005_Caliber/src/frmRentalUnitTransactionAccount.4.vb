@@ -198,9 +198,9 @@ Partial Public Class frmRentalUnitTransactionAccount
                             End If
 
                         Else
-                            ' A null AppliedAmount counts as 0, so an unapplied debit of 100 is
+                            ' A null AppliedAmount counts as 0, so an unapplied charge of 100 is
                             ' coloured.
-                            If ART.PostingCode.Type = AlmeVo.Enums.PostingCodeTypes.Debit And ART.Amount <> xNullFunctions.decNull(row.Item("AppliedAmount"), 0, True, Nothing) Then
+                            If ART.PostingCode.Type = AlmeVo.Enums.PostingCodeTypes.Charge And ART.Amount <> xNullFunctions.decNull(row.Item("AppliedAmount"), 0, True, Nothing) Then
                                 If intCount Mod 2 = 0 Then
                                     CustomBackColor = Color.FromArgb(194, 86, 95)
                                 Else

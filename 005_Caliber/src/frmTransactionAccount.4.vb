@@ -192,15 +192,15 @@ Partial Public Class frmTransactionAccount
                             End If
                         Else
                             ' Precedence is reversal, then dispute, then unapplied amount. A
-                            ' credit of 100 with 100 applied is not coloured. A debit of -40 needs
+                            ' charge of 100 with 100 applied is not coloured. A payment of -40 needs
                             ' AppliedAmount 40 to be uncoloured.
-                            If myObject.PostingCode.Type = AlmeVo.Enums.PostingCodeTypes.Credit And myObject.Amount <> xNullFunctions.decNull(row("AppliedAmount")) Then
+                            If myObject.PostingCode.Type = AlmeVo.Enums.PostingCodeTypes.Charge And myObject.Amount <> xNullFunctions.decNull(row("AppliedAmount")) Then
                                 If countRows Mod 2 = 0 Then
                                     cellBackColor = Color.FromArgb(194, 86, 95)
                                 Else
                                     cellBackColor = Color.FromArgb(201, 93, 102)
                                 End If
-                            ElseIf myObject.PostingCode.Type = AlmeVo.Enums.PostingCodeTypes.Debit And -myObject.Amount <> xNullFunctions.decNull(row("AppliedAmount")) Then
+                            ElseIf myObject.PostingCode.Type = AlmeVo.Enums.PostingCodeTypes.Credit And -myObject.Amount <> xNullFunctions.decNull(row("AppliedAmount")) Then
                                 If countRows Mod 2 = 0 Then
                                     cellBackColor = Color.FromArgb(124, 191, 114)
                                 Else

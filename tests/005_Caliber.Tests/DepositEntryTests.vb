@@ -25,9 +25,11 @@ Public Class DepositEntryTests
 
     ' Two checks (50.00 from Ana Silva, 175.00 from James Carter), each found by the owner search (its
     ' grid showing the owner's name), entered with the payment code and posted: a payment on each
-    ' home's account and one deposit in the ledger, Operating Cash against Homeowner Receivables.
+    ' home's account and one deposit in the ledger, Operating Cash against Homeowner Receivables, which Chart of accounts >
+    ' View on Operating Cash lists as Dep Entry and whose View opens the deposit entry batch.
     <Fact>
     Public Sub DepositOfTwoChecks_PostsAPaymentOnEachHomesAccount()
+        Dim source As Object = Nothing, batch As Boolean = False
         Sta.Run(Sub()
                     Using f As New Caliber.frmDepositEntry(), answering As New Timer With {.Interval = 300, .Enabled = True}
                         ' The batch description asked for at posting is taken as offered; the
@@ -58,6 +60,18 @@ Public Class DepositEntryTests
                         Next
                         Click(f, "btnPost")
                     End Using
+                    Caliber.Globals.gUserSettingsPath = IO.Path.GetTempPath()
+                    Using v As New Caliber.frmGLViewer()
+                        v.LoadForm(Common_Objects.CommonFunctions.GetAccount(1, mDB.Data), New Common_Objects.Client(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1), True, Drawing.Point.Empty, New Drawing.Size(1000, 600))
+                        Dim grid = Field(Of ControlsLib.DJDataGridView)(v, "_dgMainGL")
+                        Dim row = grid.AllRows.First(Function(r) CType(r.Tag, DataRow)("Description").ToString().StartsWith("Deposit"))
+                        grid.SelectRow(row)
+                        source = grid.GetCellValue(row, 2)
+                        Using closing = Closer(Sub() Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToList().ForEach(Sub(x) x.Close()))
+                            v.bbiView.PerformClick()
+                        End Using
+                        batch = Application.OpenForms.OfType(Of Caliber.frmDepositEntryBatchViewer)().Any()
+                    End Using
                 End Sub)
         Dim ds As New DataSet, er As String = ""
         Assert.True(mDB.Data.SelectFill("SELECT UnitAccountID, RefNumber, Amount, GLTransactionID FROM ARTransactions WHERE PostingDate = CURRENT_DATE ORDER BY UnitAccountID", "AR", ds, er), er)
@@ -65,6 +79,8 @@ Public Class DepositEntryTests
         Assert.Equal({"1 2002 -175", "2 1001 -50"}, ar.Select(Function(r) $"{r(0)} {r(1)} {CDec(r(2)):0.##}").ToArray())
         Dim gl = mDB.Read("SELECT AccountID, Debit, Amount FROM GeneralLedger WHERE TransactionID = ? AND Description LIKE 'Deposit%' ORDER BY AccountID", CInt(ar.First()(3)))
         Assert.Equal({"1 True 225", "3 False 225"}, gl.Rows.Cast(Of DataRow)().Select(Function(r) $"{r(0)} {r(1)} {CDec(r(2)):0.##}").ToArray())
+        Assert.Equal("Dep Entry", source)
+        Assert.True(batch)
     End Sub
 
 End Class

@@ -48,4 +48,32 @@ Public Class HomeAccountLedgerTests
                     Assert.Equal("Fees", shown?.TAcctName)
                 End Sub)
     End Sub
+
+    ' WCH-0001's Assessments ledger (its 150.00 assessment and 150.00 payment, neither applied) coloured by the legend
+    ' under it: the charge not fully paid red, the payment with an unapplied balance green.
+    <Fact>
+    Public Sub Ledger_ColoursTheUnpaidChargeRed_AndTheUnappliedPaymentGreen()
+        Dim shown As String() = Nothing
+        Sta.Run(Sub()
+                    Caliber.Globals.fMain = New Caliber.frmMain()
+                    Caliber.Globals.gCore.LoadStubs()
+                    Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(Caliber.Globals.gCore.Clients.Cast(Of Common_Objects.Client)().First(Function(c) c.ClientID = 1))
+                    Caliber.Globals.gCore.CurrentUnitAccount = Common_Objects.CommonFunctions.LoadUnitAccount(1)
+                    Using host As New Form(), summary As New Caliber.frmUnitAccountTransactionAccounts(),
+                          closer As New Timer With {.Interval = 500, .Enabled = True}
+                        AddHandler closer.Tick, Sub()
+                                                    Dim d = Application.OpenForms.OfType(Of Caliber.frmTransactionAccount)().FirstOrDefault(Function(f) f.Visible)
+                                                    If d Is Nothing OrElse CType(Member(d, "bwLoadTransactions"), System.ComponentModel.BackgroundWorker).IsBusy Then Return
+                                                    Dim arts = CType(Member(d, "ARTCollection"), ArrayList), colours = CType(Member(d, "CustomColors"), ArrayList)
+                                                    shown = Enumerable.Range(0, arts.Count).Select(Function(i) $"{arts(i).Description} {arts(i).Amount:0.##} {If(colours(i) = Drawing.Color.Transparent, "plain", If(colours(i).R > colours(i).G, "red", "green"))}").ToArray()
+                                                    d.Close()
+                                                End Sub
+                        host.Controls.Add(summary)
+                        host.Show()
+                        summary.SelectUnitAccount()
+                        summary.OpenAccount(1)
+                    End Using
+                End Sub)
+        Assert.Equal({"Quarterly Assessment 150 red", "Payment -150 green"}, shown)
+    End Sub
 End Class

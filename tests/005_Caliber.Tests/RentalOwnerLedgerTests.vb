@@ -51,4 +51,35 @@ Public Class RentalOwnerLedgerTests
         Assert.Equal(1, rows)
         Assert.Contains("$200.00", balance)
     End Sub
+
+    ' HVR-0101's ledger (its $200.00 dues and $200.00 payment, neither applied) coloured by the legend under it: the
+    ' charge not fully paid red, the payment with an unapplied balance green.
+    <Fact>
+    Public Sub RentalOwnerLedger_ColoursTheUnpaidChargeRed_AndTheUnappliedPaymentGreen()
+        Dim shown As String() = Nothing, ticks As Integer = 0
+        Sta.Run(Sub()
+                    Caliber.Globals.fMain = New Caliber.frmMain()
+                    Caliber.Globals.gCore.LoadStubs()
+                    Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(Caliber.Globals.gCore.Clients.Cast(Of Common_Objects.Client)().First(Function(c) c.ClientID = 2))
+                    Caliber.Globals.gCore.CurrentUnitAccount = Common_Objects.CommonFunctions.LoadUnitAccount(4)
+                    Using host As New Form(), summary As New Caliber.frmUnitAccountTransactionAccounts(),
+                          closing As Timer = Closer(Sub()
+                                                        Dim d = Application.OpenForms.OfType(Of Caliber.frmRentalUnitTransactionAccount)().FirstOrDefault(Function(f) f.Visible)
+                                                        If d Is Nothing Then Return
+                                                        ticks += 1
+                                                        If CType(Member(d, "lblTodaysBal"), Control).Text.Contains("9,999.99") AndAlso ticks < 40 Then Return
+                                                        Dim arts = CType(Member(d, "ARTCollection"), ArrayList), colours = CType(Member(d, "CustomColors"), ArrayList)
+                                                        shown = Enumerable.Range(0, arts.Count).Select(Function(i) $"{arts(i).Description} {arts(i).Amount:0.##} {If(colours(i) = Drawing.Color.Transparent, "plain", If(colours(i).R > colours(i).G, "red", "green"))}").ToArray()
+                                                        d.Close()
+                                                    End Sub)
+                        host.Controls.Add(summary)
+                        host.Show()
+                        summary.SelectUnitAccount()
+                        Dim grid = CType(Member(summary, "dgMain"), ControlsLib.DJDataGridView)
+                        grid.SelectRow(grid.AllRows(0))
+                        Invoke(summary, "dgMain_CellDoubleClick", Nothing, Nothing)
+                    End Using
+                End Sub)
+        Assert.Equal({"Monthly Owner Dues 200 red", "Payment -200 green"}, shown)
+    End Sub
 End Class

@@ -35,7 +35,7 @@ Public Class GeneralLedgerEntry
     System = AR
         ' Names the 005 (Caliber) files use.
         AccountsReceivable = AR
-        ARPayment = AR
+        ARPayment = DepositEntry ' the Deposit Entry form's rows (DepositBucket)
         ARSystem = AR
         Architectural = AR
         BankTransfer = GL ' the chart of accounts' transfer between two bank accounts: a GL entry
