@@ -323,6 +323,9 @@ Partial Public Class frmRentalUnitTransactionAccount
 
 						mArPrintOut = New ArrayList
 						Dim dPrintLateFeeDate As Date
+						' A rental account comes from the group's account list without its unit, whose
+						' address each coupon prints.
+						If mCurUnitAccount.Unit Is Nothing Then mCurUnitAccount.LoadUnit(sErr)
 
 						For Each co As BelteLin.CouponObject In alCoupons
 							' Start building the coupons

@@ -203,7 +203,7 @@ theString:
             e.PageSettings.Margins = New System.Drawing.Printing.Margins(0, 0, 0, 0)
             For Each pobj As SharedObjects.PrintOutObject In mArPrintOut
                 e.Graphics.DrawImage(pobj.BMP, pobj.DestRect.X, pobj.DestRect.Y, pobj.BMP.Width * 100.0F / pobj.BMP.HorizontalResolution, pobj.BMP.Height * 100.0F / pobj.BMP.VerticalResolution)
-                e.Graphics.DrawImage(pobj.BMP, pobj.DestRect, New RectangleF(0, 0, pobj.BMP.Width, pobj.BMP.Height), GraphicsUnit.Pixel)
+                e.Graphics.DrawImage(pobj.BMP, pobj.DestRect)
             Next
             ' The list is emptied after drawing so the same images are not printed again by a
             ' later print job.

@@ -1,8 +1,9 @@
 Imports System.Windows.Forms
 Imports Xunit
 
-' A coupon book: Send Coupon Book on a home's transaction account (frmTransactionAccount), opened from the
-' Accounting Summary, printed with the default coupon layout to the default printer, the print queue of services.sh.
+' A coupon book: Send Coupon Book on a home's transaction account (frmTransactionAccount) or a rental unit's
+' (frmRentalUnitTransactionAccount), opened from the Accounting Summary, printed with the default coupon layout to the
+' default printer, the print queue of services.sh.
 ' With the stand-in services up (a printer among them), a run of its own (.ci/test: the trait Needs=services).
 <Trait("Needs", "services")>
 Public Class CouponBookPrintTests
@@ -29,6 +30,35 @@ Public Class CouponBookPrintTests
     ' at its right lie on the page.
     <Fact>
     Public Sub CouponBook_DrawsEachCouponInItsSlot()
+        AssertCouponsInSlots(PrintCouponBook(Of Caliber.frmTransactionAccount)(
+            Sub(summary)
+                Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(New Common_Objects.Client(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1) With {.ClientID = 1})
+                Caliber.Globals.gCore.CurrentUnitAccount = Common_Objects.CommonFunctions.LoadUnitAccount(1)
+                Caliber.Globals.gCore.CurrentUnitAccount.Unit = New Common_Objects.Unit(1)
+                summary.SelectUnitAccount()
+                summary.OpenAccount(1)
+            End Sub))
+    End Sub
+
+    ' The rental ledger's coupon book (Harbor View Rentals, HVR-0101's account as the rental owner list gives it, without
+    ' its unit): its coupons are printed, each in its slot.
+    <Fact>
+    Public Sub RentalCouponBook_DrawsEachCouponInItsSlot()
+        AssertCouponsInSlots(PrintCouponBook(Of Caliber.frmRentalUnitTransactionAccount)(
+            Sub(summary)
+                Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(Caliber.Globals.gCore.Clients.Cast(Of Common_Objects.Client)().First(Function(c) c.ClientID = 2))
+                Caliber.Globals.gCore.CurrentUnitAccount = Common_Objects.CommonFunctions.LoadUnitAccount(4)
+                summary.SelectUnitAccount()
+                Dim grid = CType(Member(summary, "dgMain"), ControlsLib.DJDataGridView)
+                grid.SelectRow(grid.AllRows(0))
+                Click(summary, "bbiView")
+            End Sub))
+    End Sub
+
+    ' Saves a default coupon layout, opens an account's ledger (form T) from the Accounting Summary as OPEN does, sends
+    ' its coupon book to the printer and returns the pictures of the pages printed.
+    Private Function PrintCouponBook(Of T As Form)(open As Action(Of Caliber.frmUnitAccountTransactionAccounts)) As String()()
+        Dim before = mQueue.Printed
         Sta.Run(Sub()
                     ' Coupon Layouts: <new>, named at its prompt; 6.0625 x 2.75, Default ticked; Save.
                     Using layouts As New Caliber.frmCouponLayout(), namer = Answer(Sub(d)
@@ -42,9 +72,6 @@ Public Class CouponBookPrintTests
                         layouts.btnSave.PerformClick()
                     End Using
                     Caliber.Globals.fMain = New Caliber.frmMain()
-                    Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(New Common_Objects.Client(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1) With {.ClientID = 1})
-                    Caliber.Globals.gCore.CurrentUnitAccount = Common_Objects.CommonFunctions.LoadUnitAccount(1)
-                    Caliber.Globals.gCore.CurrentUnitAccount.Unit = New Common_Objects.Unit(1)
                     Dim sent As Boolean = False
                     Using host As New Form(), summary As New Caliber.frmUnitAccountTransactionAccounts(),
                           answerer As New Timer With {.Interval = 300, .Enabled = True}
@@ -53,7 +80,7 @@ Public Class CouponBookPrintTests
                                                       Dim options = Application.OpenForms.OfType(Of Caliber.frmCouponOptions)().FirstOrDefault(Function(f) f.Visible)
                                                       If options IsNot Nothing Then Click(options, "btnProcess") : Return
                                                       Answer() ' a message, the print dialog: OK
-                                                      Dim account = Application.OpenForms.OfType(Of Caliber.frmTransactionAccount)().FirstOrDefault(Function(f) f.Visible)
+                                                      Dim account = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
                                                       If account Is Nothing Then Return
                                                       If sent Then account.Close() : Return
                                                       sent = True
@@ -61,13 +88,14 @@ Public Class CouponBookPrintTests
                                                   End Sub
                         host.Controls.Add(summary)
                         host.Show()
-                        summary.SelectUnitAccount()
-                        summary.OpenAccount(1)
+                        open(summary)
                     End Using
                 End Sub)
-        Dim pdf = Assert.Single(StandInServices.WaitFor(Function() mQueue.Printed, 1))
-        Dim images = StandInServices.ImageList(pdf)
-        ' Columns: page num type width height ... object ID x-ppi y-ppi; a picture's width in inches is its width over its x-ppi.
+        Return StandInServices.WaitFor(Function() mQueue.Printed.Except(before).ToArray(), 1).SelectMany(Function(p) StandInServices.ImageList(p)).ToArray()
+    End Function
+
+    ' Columns: page num type width height ... object ID x-ppi y-ppi; a picture's width in inches is its width over its x-ppi.
+    Private Shared Sub AssertCouponsInSlots(images As String()())
         Assert.NotEmpty(images)
         Assert.All(images, Sub(i) Assert.InRange(CInt(i(3)) / CInt(i(12)), 6.0, 6.2))
     End Sub
