@@ -62,7 +62,8 @@ Public Class ClosedPeriodAndSignInTests
                         AddHandler answerer.Tick, Sub() answer()
                         AddHandler ticker.Tick, Sub()
                                                     Dim d = Application.OpenForms.OfType(Of Caliber.frmRentalUnitTransactionAccount)().FirstOrDefault(Function(f) f.Visible)
-                                                    If d Is Nothing OrElse started OrElse CType(Member(d, "lblTodaysBal"), Control).Text.Contains("9,999.99") Then Return
+                                                    If d Is Nothing OrElse started OrElse CType(Member(d, "lblTodaysBal"), Control).Text.Contains("9,999.99") OrElse
+                                                       Application.OpenForms.OfType(Of Common_Objects.frmStatus)().Any(Function(s) s.Visible) Then Return
                                                     started = True
                                                     CType(Member(d, "gvmain"), DevExpress.XtraGrid.Views.Grid.GridView).SelectRow(0)
                                                     CType(Member(d, "ReverseEntryToolStripMenuItem"), ToolStripMenuItem).PerformClick()
