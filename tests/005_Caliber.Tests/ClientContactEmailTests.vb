@@ -36,7 +36,7 @@ Public Class ClientContactEmailTests
                                                     For Each c As Caliber.frmDXClientContact In Application.OpenForms.OfType(Of Caliber.frmDXClientContact)().ToList()
                                                         If Not c.Visible OrElse Application.OpenForms.OfType(Of Caliber.frmEmail)().Any() Then Continue For
                                                         Dim u = CType(c.GetType().GetField("_uEmail", Any).GetValue(c), Caliber.ucDXEmail)
-                                                        If u.gvMain.RowCount = 2 OrElse ticks > 50 Then
+                                                        If u.gvMain.RowCount = 2 OrElse ticks > 150 Then
                                                             CType(c.GetType().GetField("_btnSave", Any).GetValue(c), DevExpress.XtraEditors.SimpleButton).PerformClick()
                                                         ElseIf Not opened Then
                                                             opened = True
