@@ -93,7 +93,8 @@ Public Class EmailSendSettingsTests
             Do Until IO.File.Exists(IO.Path.Combine(dir, "stubs/SendGrid/bin/Debug/SendGridStandIn.exe"))
                 dir = IO.Path.GetDirectoryName(dir.TrimEnd("/"c))
             Loop
-            mHost = Process.Start(New ProcessStartInfo("mono", IO.Path.Combine(dir, "stubs/SendGrid/bin/Debug/SendGridStandIn.exe") & " http://localhost:" & port & "/ " & mKept) With {.UseShellExecute = False})
+            ' Its own output pipes: the test runner's output is not held open by it should the runner die.
+            mHost = Process.Start(New ProcessStartInfo("mono", IO.Path.Combine(dir, "stubs/SendGrid/bin/Debug/SendGridStandIn.exe") & " http://localhost:" & port & "/ " & mKept) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
             AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() mHost.Kill()
             Environment.SetEnvironmentVariable("SENDGRID_HOST", "http://localhost:" & port)
             Threading.Thread.Sleep(2000)
