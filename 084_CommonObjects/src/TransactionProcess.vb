@@ -306,11 +306,9 @@ Public Class TransactionProcess
                 ' and -25 give 75, and since bLoadedPos stays False the first entry takes the
                 ' credit account.
                 nTransTotal = Math.Abs(nTransTotal)
-                ' The GL pair is written for accrual clients and GL-type posting codes (GL is the
-                ' Credit type: payments, debiting the code's debit account, the bank), so a cash-basis
-                ' payment raises cash once and its application then moves it to income; cash-basis
-                ' charges add no GL entries here. _accountingBasis holds the basis of the last
-                ' transaction in the loop.
+                ' The GL pair is written only for accrual clients or GL-type posting codes, so
+                ' cash-basis AR batches add no GL entries here. _accountingBasis holds the basis
+                ' of the last transaction in the loop.
                 If nTransTotal <> 0 And (_accountingBasis = AccountingBasis.Accrual Or mPostingCode.Type = PostingCodeTypes.GL) Then
                     Dim objGL As GeneralLedgerEntry
                     objGL = New TelmeviaData.GeneralLedgerEntry
