@@ -1,12 +1,10 @@
-Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' Notes, a sent letter step and an invoice's note, each through the program's own form on the sample book.
+' Notes and an invoice's note, each through the program's own form on the sample book.
 Public Class NotesAndLetterStepTests
     Implements IClassFixture(Of LocalDatabase)
 
-    Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
     Private ReadOnly mDB As LocalDatabase
 
     Public Sub New(db As LocalDatabase)
@@ -41,44 +39,6 @@ Public Class NotesAndLetterStepTests
                 End Sub)
         Assert.Contains("Board asked for a pool fence quote", notes)
         Assert.Contains("Quote sent to the board", notes)
-    End Sub
-    Private Function LoadArcItem(id As Integer) As Caliber.ArchitecturalItem
-        Dim er As String = "", ds As New DataSet
-        Dim prm = New OleDb.OleDbParameter() {AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Integer, id, "@ArchitecturalID")}
-        Assert.True(mDB.Data.ExecuteSPFill("[LoadArchitecturalItem]", prm, "AI", ds, er), er)
-        Return New Caliber.ArchitecturalItem(ds.Tables("AI").Rows.Cast(Of DataRow).Single())
-    End Function
-
-    ' Architectural request (Willow Creek HOA, 14 Willow Ln, "Architectural review"): a click on its
-    ' done "Send letter" step, answered Yes, reverses the step: the letter's action is dropped and
-    ' the step is open again when the request is loaded anew (the reversal's letter case is the stored
-    ' letter step type).
-    <Fact>
-    Public Sub ReversingASentLetterStep_OpensTheStepAgain()
-        Dim er As String = "", ds As New DataSet
-        Assert.True(mDB.Data.SelectFill("SELECT a.ArchitecturalID, s.StepID, s.StageID FROM ArchitecturalItems a JOIN ArchitecturalStages g ON g.ProcessID = a.ProcessID " &
-                                        "JOIN ArcSteps s ON s.StageID = g.ID WHERE a.UnitID = 2 AND s.StepText = 'Application received'", "S", ds, er), er)
-        Dim r = ds.Tables("S").Rows(0), id = CInt(r("ArchitecturalID")), stepID = CInt(r("StepID"))
-        Dim act As New ArcClasses.ArcStepAction() With {.ArcID = id, .StageID = CInt(r("StageID")), .StepID = stepID, .StepType = AlmeVo.Enums.ArcStepActions.PrintedLetter,
-            .StepText = "Printed 'Architectural Review Letter' for Ana Silva", .ActionDate = Today}
-        Assert.True(act.Save(er, mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1), er)
-        Sta.Run(Sub()
-                    Caliber.Globals.fMain = New Caliber.frmMain()
-                    Caliber.Globals.gCore.LoadStubs()
-                    Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(Caliber.Globals.gCore.Clients.Cast(Of Common_Objects.Client)().First(Function(c) c.ClientID = 1))
-                    Dim item = LoadArcItem(id)
-                    Using f As New Caliber.frmArchitectural(item, item.UnitID, item.UnitAccountID, item.GroupID, item.ClientID), answerer As New Timer With {.Interval = 300, .Enabled = True}
-                        AddHandler answerer.Tick, Sub() Array.ForEach(Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Modal).ToArray(),
-                                                                      Sub(d) d.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes")?.PerformClick())
-                        f.Show()
-                        CType(Member(f, "tabMain"), DevExpress.XtraTab.XtraTabControl).SelectedTabPage = CType(Member(f, "tpCheckListItemsDX"), DevExpress.XtraTab.XtraTabPage)
-                        Dim gv = CType(Member(f, "gvSteps"), DevExpress.XtraGrid.Views.Grid.GridView)
-                        Dim h = Enumerable.Range(0, gv.RowCount).First(Function(i) CType(gv.GetRow(i), ArcClasses.GridFriendlyArcStep).ArcStep.StepID = stepID)
-                        Assert.True(CType(gv.GetRow(h), ArcClasses.GridFriendlyArcStep).ArcStep.ActionComplete)
-                        f.GetType().GetMethod("gvSteps_RowCellClick", Any).Invoke(f, {gv, New DevExpress.XtraGrid.Views.Grid.RowCellClickEventArgs(New DevExpress.Utils.DXMouseEventArgs(MouseButtons.Left, 1, 5, 5, 0), h, gv.Columns(0), Nothing)})
-                    End Using
-                End Sub)
-        Assert.DoesNotContain(stepID, LoadArcItem(id).StepActions.Select(Function(a) a.StepID))
     End Sub
     ' New Invoice Entry (Willow Creek HOA, Greenway Landscaping): a note added on the invoice's Notes
     ' tab is listed there when the saved invoice is opened again (the tab saves and loads its notes

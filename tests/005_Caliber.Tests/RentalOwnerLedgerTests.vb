@@ -45,7 +45,7 @@ Public Class RentalOwnerLedgerTests
                         summary.SelectUnitAccount()
                         Dim grid = CType(Member(summary, "dgMain"), ControlsLib.DJDataGridView)
                         grid.SelectRow(grid.AllRows(0))
-                        Invoke(summary, "dgMain_CellDoubleClick", Nothing, Nothing)
+                        Click(summary, "bbiView")
                     End Using
                 End Sub)
         Assert.Equal(1, rows)
@@ -77,7 +77,7 @@ Public Class RentalOwnerLedgerTests
                         summary.SelectUnitAccount()
                         Dim grid = CType(Member(summary, "dgMain"), ControlsLib.DJDataGridView)
                         grid.SelectRow(grid.AllRows(0))
-                        Invoke(summary, "dgMain_CellDoubleClick", Nothing, Nothing)
+                        Click(summary, "bbiView")
                     End Using
                 End Sub)
         Assert.Equal({"Monthly Owner Dues 200 red", "Payment -200 green"}, shown)
