@@ -71,21 +71,36 @@ Public Class BillingJobTests2
     End Sub
 
     ' Billing record (frmBillingRecord): New > Select All bills each home of the association; the record
-    ' saved and opened again is eligible on its first posting day, which it has not run on, and its
-    ' preview lists a charge for each home.
+    ' saved and opened again (Edit on the association's billing records list) is eligible on its first
+    ' posting day, which it has not run on, and its preview lists a charge for each home.
     <Fact>
     Public Sub BillingRecord_ForAllHomes_SavedAndEditedIsEligible_AndPreviewsEachHome()
         Exec("DELETE FROM BillingRuns; DELETE FROM BillingRecordItems; DELETE FROM BillingRecords")
         SharedObjects.Globals.gUsr.AddProp("Manage Billing Records")
         Dim client As New Common_Objects.Client(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1) With {.ClientID = 1}
+        Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(client)
         Dim firstPost As Date = If(Today.Day = 1, Today, New Date(Today.Year, Today.Month, 1).AddMonths(1))
-        Dim previewed As Integer = -1
+        Dim previewed As Integer = -1, rows As Integer = -1, nextPost As String = "", eligible As Boolean
+        Dim edit As Windows.Forms.Form = Nothing
         Sta.Run(Sub()
-                    Using closer As New Windows.Forms.Timer With {.Interval = 300, .Enabled = True}, f As New Caliber.frmBillingRecord()
+                    Using closer As New Windows.Forms.Timer With {.Interval = 300, .Enabled = True}, f As New Caliber.frmBillingRecord(),
+                          host As New Windows.Forms.Form(), list As New Caliber.frmBillingRecords()
                         AddHandler closer.Tick, Sub()
                                                     For Each m In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(d) d.Modal).ToList()
                                                         If TypeOf m Is Caliber.frmBillingPreviewDX Then previewed = CType(Member(m, "dgMain"), ControlsLib.DJDataGridView).AllRows.Count
-                                                        m.Close()
+                                                        If TypeOf m Is Caliber.frmBillingRecord AndAlso edit Is Nothing Then
+                                                            ' The record as Edit opened it; its Preview, then the record closed.
+                                                            edit = m
+                                                            rows = CType(Member(m, "dgMain"), Windows.Forms.DataGridView).Rows.Count
+                                                            nextPost = Member(m, "lblNextPostingDate").Text
+                                                            eligible = CBool(Member(m, "bIsEligible"))
+                                                            m.BeginInvoke(New Action(Sub()
+                                                                                         Click(m, "bbiPreview")
+                                                                                         m.Close()
+                                                                                     End Sub))
+                                                        ElseIf m IsNot edit Then
+                                                            m.Close()
+                                                        End If
                                                     Next
                                                 End Sub
                         f.LoadForm(client, Nothing)
@@ -96,47 +111,20 @@ Public Class BillingJobTests2
                         Member(f, "cboTransactionAccounts").Text = "Assessments"
                         Member(f, "txtAmount").Text = "125"
                         Click(f, "btnSave")
-                        Using edit As New Caliber.frmBillingRecord()
-                            edit.LoadForm(client, CType(Member(f, "mCurBR"), Common_Objects.BillingRecord))
-                            Assert.Equal(3, CType(Member(edit, "dgMain"), Windows.Forms.DataGridView).Rows.Count)
-                            Assert.Equal(firstPost.ToShortDateString(), Member(edit, "lblNextPostingDate").Text)
-                            Assert.True(CBool(Member(edit, "bIsEligible")))
-                            edit.Show()
-                            Click(edit, "bbiPreview")
-                        End Using
+                        host.Controls.Add(list)
+                        host.Show()
+                        list.LoadForm()
+                        WaitFor(Function() list.LoadedInitial)
+                        Dim grid = CType(Member(list, "dgMain"), ControlsLib.DJDataGridView)
+                        grid.SelectRow(grid.AllRows.Single(Function(r) CStr(grid.GetCellValue(r, 0)) = "Monthly Dues"))
+                        Click(list, "tsbEdit")
                     End Using
                 End Sub)
+        Assert.NotNull(edit)
+        Assert.Equal(3, rows)
+        Assert.Equal(firstPost.ToShortDateString(), nextPost)
+        Assert.True(eligible)
         Assert.Equal(3, previewed)
-    End Sub
-
-    ' Billing preview: Create One-Time Billing Record, in the tree's menu on the association's node and on
-    ' a billing record's node under it, opens the billing record dialog for the association.
-    <Fact>
-    Public Sub BillingPreview_OneTimeRecord_OpensFromTheAssociationAndFromItsBillingRecord()
-        Exec("DELETE FROM BillingRuns; DELETE FROM BillingRecords;" &
-             "INSERT INTO BillingRecords (ClientID, Name, PostingCodeID, Amount, CalcType, PostingDay, Frequency, StartDate, EndDate) VALUES " &
-             "(1, 'Monthly Dues', 1, 150, 0, 1, 0, '2020-01-01', '2099-12-31')")
-        Dim opened As New List(Of Integer)
-        Sta.Run(Sub()
-                    Using closer As New Windows.Forms.Timer With {.Interval = 300, .Enabled = True}, f As New Caliber.frmBillingPreviewDX(True, 600, 800, False)
-                        AddHandler closer.Tick, Sub()
-                                                    For Each d In Windows.Forms.Application.OpenForms.OfType(Of Caliber.frmBillingRecord)().ToList()
-                                                        opened.Add(CType(Member(d, "mCurClient"), Common_Objects.Client).ClientID) : d.Close()
-                                                    Next
-                                                End Sub
-                        f.LoadForm()
-                        f.Show()
-                        Dim tree = CType(Member(f, "_tvMain"), DevExpress.XtraTreeList.TreeList)
-                        Dim record = Nodes(tree).Single(Function(n) TypeOf n.Tag Is Common_Objects.BillingRecord)
-                        For Each node In {record.ParentNode, record}
-                            tree.FocusedNode = node
-                            tree.ContextMenuStrip.Show(tree, Drawing.Point.Empty)
-                            Assert.True(tree.ContextMenuStrip.Visible)
-                            Click(f, "CreateOneTimeBillingRecordToolStripMenuItem")
-                        Next
-                    End Using
-                End Sub)
-        Assert.Equal({1, 1}, opened)
     End Sub
 
     ' Statements (StatementDataLoader): the period is read in slices; the lines keep the balance
@@ -177,5 +165,47 @@ Public Class BillingJobTests2
                         Assert.Equal(duesID, records.Single().BillingRecordID)
                     End Using
                 End Sub)
+    End Sub
+End Class
+
+' The billing preview on the sample book as loaded, with its billing records: a class of its own, as each
+' class starts from the sample book and the tests above empty the billing records.
+Public Class BillingPreviewSampleBookTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Public Sub New(db As LocalDatabase)
+        Caliber.Globals.DT = db.Data
+        Common_Objects.Globals.DT = db.Data
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+        Caliber.Globals.gMgmtCO = New Common_Objects.MgmtCo(SharedObjects.Globals.gUsr)
+        Caliber.Globals.gCore = New DataCore.Core(db.Data)
+        Caliber.Globals.gDepositSettings = New Common_Objects.DepositSettings()
+    End Sub
+
+    ' Billing preview: Create One-Time Billing Record, in the tree's menu on the association's node and on
+    ' the node of its billing record Quarterly Assessment, opens the billing record dialog for the association.
+    <Fact>
+    Public Sub BillingPreview_OneTimeRecord_OpensFromTheAssociationAndFromItsBillingRecord()
+        Dim opened As New List(Of Integer)
+        Sta.Run(Sub()
+                    Using closer As New Windows.Forms.Timer With {.Interval = 300, .Enabled = True}, f As New Caliber.frmBillingPreviewDX(True, 600, 800, False)
+                        AddHandler closer.Tick, Sub()
+                                                    For Each d In Windows.Forms.Application.OpenForms.OfType(Of Caliber.frmBillingRecord)().ToList()
+                                                        opened.Add(CType(Member(d, "mCurClient"), Common_Objects.Client).ClientID) : d.Close()
+                                                    Next
+                                                End Sub
+                        f.LoadForm()
+                        f.Show()
+                        Dim tree = CType(Member(f, "_tvMain"), DevExpress.XtraTreeList.TreeList)
+                        Dim record = tree.GetNodeList().Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().Single(Function(n) n.GetDisplayText(0) = "Quarterly Assessment")
+                        For Each node In {record.ParentNode, record}
+                            tree.FocusedNode = node
+                            tree.ContextMenuStrip.Show(tree, Drawing.Point.Empty)
+                            Assert.True(tree.ContextMenuStrip.Visible)
+                            Click(f, "CreateOneTimeBillingRecordToolStripMenuItem")
+                        Next
+                    End Using
+                End Sub)
+        Assert.Equal({1, 1}, opened)
     End Sub
 End Class
