@@ -1038,7 +1038,7 @@ Public Class Enums
         ByPercent = PercentBilling
         ByRentalAmount = RentalAmount
         EvenDistribution = EvenDist
-        Fixed_Amounts = Fixed
+        Fixed_Amounts = 6
         PercentOfTotalBillingRecords = PercentBilling
         Post_Based_On_Percent_Of_Revenue = 8
         SquareFoot = SQFT

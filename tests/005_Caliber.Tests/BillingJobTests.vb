@@ -116,6 +116,32 @@ Public Class BillingJobTests
                     End Using
                 End Sub)
     End Sub
+    ' Billing record (frmBillingRecord): New > Select All, a Fixed record with its amount left empty:
+    ' Save asks for the amount and stores no record.
+    <Fact>
+    Public Sub BillingRecord_FixedWithNoAmount_AsksForTheAmount_AndIsNotSaved()
+        Exec("DELETE FROM BillingRuns; DELETE FROM BillingRecordItems; DELETE FROM BillingRecords")
+        SharedObjects.Globals.gUsr.AddProp("Manage Billing Records")
+        Dim client As New Common_Objects.Client(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1) With {.ClientID = 1}
+        Dim shown As New List(Of String)
+        Sta.Run(Sub()
+                    Using answerer = Answer(Sub(m)
+                                                shown.Add(CStr(Member(m, "msgbox_text")))
+                                                m.Close()
+                                            End Sub), f As New Caliber.frmBillingRecord()
+                        f.LoadForm(client, Nothing)
+                        f.Show()
+                        Click(f, "bbiSelectAll")
+                        Member(f, "txtName").Text = "Pool Fee"
+                        Member(f, "cboPostingCodes").Text = "ASMT"
+                        Member(f, "cboTransactionAccounts").Text = "Assessments"
+                        Assert.Equal("Fixed", Member(f, "cboCalcTypes").Text)
+                        Click(f, "btnSave")
+                    End Using
+                End Sub)
+        Assert.Equal({"Please enter an amount for this billing record."}, shown)
+        Assert.Equal(0L, CLng(mDB.Read("SELECT count(*) FROM BillingRecords").Rows(0)(0)))
+    End Sub
     ' Coupons (FrmPendingCouponQueue): the queued coupon books are listed with their association,
     ' account and amount.
     <Fact>
