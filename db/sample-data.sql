@@ -777,7 +777,7 @@ INSERT INTO CheckSettings (Name, IsDefault, Position, Dimensions, Logo, ClientNa
 SELECT 'Standard Check', true, 0, 0, false, true, true, true, true, true, true, false, false, true, true, 'Arial', 1, 'Arial', 0, 'Arial', 0,
   'Arial', 1, 'Arial', 0, 'Arial', 0, 'Arial', 1, 'Arial', 0, 'Arial', 0, 'Arial', 0, false, 'Arial', 1, 'Arial', 0,
   'Invoice #:true|Invoice Date:true|Description:true|Amt Paid:true', 'Invoice #:true|Invoice Date:true|Description:true|Amt Paid:true',
-  0, false, 0, 0, 0, 0, 0, 0, false, '', 0
+  0, false, 150, 0, 0, 0, 0, 0, false, '', 0
 WHERE NOT EXISTS (SELECT 1 FROM CheckSettings WHERE Name = 'Standard Check');
 -- The vendors' contacts and activity types (the XML export's VendorContact and VendorActivities), a note on Greenway
 -- Landscaping as SaveVendorNote writes it, and Bright Spark Electric's choice of e-mail for remittance advice (the mailing
