@@ -215,7 +215,8 @@ Public Class frmClient1096Preview2
             End If
         Next
         ' HasMorePages is never set, so each print job produces exactly one page.
-        If Not f1096 Is Nothing Then e.Graphics.DrawImage(f1096.kc, XPos, YPos, f1096.kc.Width * 100.0F / f1096.kc.HorizontalResolution, f1096.kc.Height * 100.0F / f1096.kc.VerticalResolution)
+        Dim bmp As Bitmap = f1096?.kc
+        If Not bmp Is Nothing Then e.Graphics.DrawImage(bmp, XPos, YPos, bmp.Width * 100.0F / bmp.HorizontalResolution, bmp.Height * 100.0F / bmp.VerticalResolution)
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.Click

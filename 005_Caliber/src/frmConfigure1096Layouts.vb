@@ -123,7 +123,8 @@ Public Class frmConfigure1096Layouts
 
 
             '===========PRINT=========
-            e.Graphics.DrawImage(mCurr1096.kc, xPosReceipt, yPos, mCurr1096.kc.Width * 100.0F / mCurr1096.kc.HorizontalResolution, mCurr1096.kc.Height * 100.0F / mCurr1096.kc.VerticalResolution)
+            Dim bmp As Bitmap = mCurr1096.kc
+            e.Graphics.DrawImage(bmp, xPosReceipt, yPos, bmp.Width * 100.0F / bmp.HorizontalResolution, bmp.Height * 100.0F / bmp.VerticalResolution)
         Catch ex As System.Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
             Throw

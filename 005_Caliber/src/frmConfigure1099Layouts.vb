@@ -165,7 +165,8 @@ Public Class frmConfigure1099Layouts
             mCurr1099.VendorCountryCode = "US"
 
             ' HasMorePages is never set, so the test always prints a single page.
-            e.Graphics.DrawImage(mCurr1099.kd, x, y, mCurr1099.kd.Width * 100.0F / mCurr1099.kd.HorizontalResolution, mCurr1099.kd.Height * 100.0F / mCurr1099.kd.VerticalResolution)
+            Dim bmp As Bitmap = mCurr1099.kd
+            e.Graphics.DrawImage(bmp, x, y, bmp.Width * 100.0F / bmp.HorizontalResolution, bmp.Height * 100.0F / bmp.VerticalResolution)
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
             Throw

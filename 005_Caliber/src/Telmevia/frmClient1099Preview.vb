@@ -360,10 +360,11 @@ Public Class frmClient1099Preview
             For Each ele As Form1099 In mARPrintableItems
                 If Not ele.Printed Then
 
-                    e.Graphics.DrawImage(ele.kd, iXOffset, iYOffset, ele.kd.Width * 100.0F / ele.kd.HorizontalResolution, ele.kd.Height * 100.0F / ele.kd.VerticalResolution)
+                    Dim bmp As Bitmap = ele.kd
+                    e.Graphics.DrawImage(bmp, iXOffset, iYOffset, bmp.Width * 100.0F / bmp.HorizontalResolution, bmp.Height * 100.0F / bmp.VerticalResolution)
                     ' The image is disposed right after drawing, so an item can be drawn only
                     ' once. Printed must be set together with it.
-                    ele.kd.Dispose()
+                    bmp.Dispose()
                     ele.Printed = True
                     ' Each form takes an equal slice of the page height. With a page height of
                     ' 1100 and 3 forms per page, each step is 366.67, rounded to 367.
