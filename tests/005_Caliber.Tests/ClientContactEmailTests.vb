@@ -26,20 +26,23 @@ Public Class ClientContactEmailTests
     Public Sub ClientContactEdit_ANewEmailAddress_IsStoredWithTheClientContact()
         Sta.Run(Sub()
                     Using f As New Caliber.frmDXClientContacts, answer As New Timer With {.Interval = 200, .Enabled = True}
-                        Dim opened As Boolean = False, ticks As Integer = 0
+                        ' only this test's windows, once shown (a window of an earlier test stays listed on its own thread)
+                        Dim opened As Boolean = False, saveBy As Date = Date.MaxValue
                         AddHandler answer.Tick, Sub()
-                                                    ticks += 1
-                                                    For Each d As Caliber.frmEmail In Application.OpenForms.OfType(Of Caliber.frmEmail)().Where(Function(x) x.Visible).ToList()
+                                                    Dim shown = Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso Not x.InvokeRequired).ToList()
+                                                    For Each d As Caliber.frmEmail In shown.OfType(Of Caliber.frmEmail)()
                                                         d.txtEmail.Text = "board.linda@willowcreek.example"
                                                         d.btnSave.PerformClick()
                                                     Next
-                                                    For Each c As Caliber.frmDXClientContact In Application.OpenForms.OfType(Of Caliber.frmDXClientContact)().ToList()
-                                                        If Not c.Visible OrElse Application.OpenForms.OfType(Of Caliber.frmEmail)().Any() Then Continue For
+                                                    For Each c As Caliber.frmDXClientContact In shown.OfType(Of Caliber.frmDXClientContact)()
+                                                        If shown.OfType(Of Caliber.frmEmail)().Any() Then Continue For
                                                         Dim u = CType(c.GetType().GetField("_uEmail", Any).GetValue(c), Caliber.ucDXEmail)
-                                                        If u.gvMain.RowCount = 2 OrElse ticks > 150 Then
+                                                        ' New once the stored address is listed, Save once the new one is listed beside it
+                                                        If u.gvMain.RowCount = 2 OrElse Date.Now > saveBy Then
                                                             CType(c.GetType().GetField("_btnSave", Any).GetValue(c), DevExpress.XtraEditors.SimpleButton).PerformClick()
-                                                        ElseIf Not opened Then
+                                                        ElseIf Not opened AndAlso u.gvMain.RowCount = 1 Then
                                                             opened = True
+                                                            saveBy = Date.Now.AddSeconds(30)
                                                             c.BeginInvoke(New Action(Sub() u.tsbNew.PerformClick()))
                                                         End If
                                                     Next
@@ -47,8 +50,11 @@ Public Class ClientContactEmailTests
                         f.Show()
                         f.LoadForm(1, "Willow Creek HOA")
                         Dim giveUp = Date.Now.AddSeconds(20)
-                        Do While f.gvMain.RowCount = 0 AndAlso Date.Now < giveUp : Application.DoEvents() : Loop
-                        f.gvMain.FocusedRowHandle = 0
+                        ' the contacts listed, the first focused and Edit enabled for it
+                        Do Until (f.gvMain.RowCount > 0 AndAlso f.tsbEdit.Enabled AndAlso Not Field(Of Control)(f, "lblProgress").Visible) OrElse Date.Now > giveUp
+                            If f.gvMain.RowCount > 0 Then f.gvMain.FocusedRowHandle = 0
+                            Application.DoEvents()
+                        Loop
                         f.tsbEdit.PerformClick()
                     End Using
                 End Sub)

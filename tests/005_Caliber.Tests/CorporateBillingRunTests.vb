@@ -32,16 +32,17 @@ Public Class CorporateBillingRunTests
         Sta.Run(Sub()
                     ' the run's two items are ticked and posted; the closer answers each modal window over it: the message boxes are noted and closed, the workflow/date dialog is noted and confirmed
                     Dim closer As New Timer With {.Interval = 200}, runner As New Timer With {.Interval = 200}
-                    AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(m) m.Modal AndAlso Not TypeOf m Is CalveNix.frmMCBRunBilling AndAlso Not TypeOf m Is Common_Objects.frmStatusComplex AndAlso Not TypeOf m Is Common_Objects.frmStatus).ToList().ForEach(
+                    AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(m) m.Visible AndAlso m.Modal AndAlso Not m.InvokeRequired AndAlso Not TypeOf m Is CalveNix.frmMCBRunBilling AndAlso Not TypeOf m Is Common_Objects.frmStatusComplex AndAlso Not TypeOf m Is Common_Objects.frmStatus).ToList().ForEach(
                         Sub(m)
                             shown.Add(If(TypeOf m Is CalveNix.frmSelectWFAndDate, "posting dialog", m.GetType().GetField("msgbox_text", Any)?.GetValue(m)))
                             If TypeOf m Is CalveNix.frmSelectWFAndDate Then m.DialogResult = DialogResult.OK Else m.Close()
                         End Sub)
                     AddHandler runner.Tick, Sub()
-                                                Dim f = Application.OpenForms.OfType(Of CalveNix.frmMCBRunBilling)().FirstOrDefault()
-                                                If f Is Nothing Then Exit Sub
+                                                ' the run window of this test once it is shown with its items listed
+                                                Dim f = Application.OpenForms.OfType(Of CalveNix.frmMCBRunBilling)().FirstOrDefault(Function(x) x.Visible AndAlso Not x.InvokeRequired)
+                                                Dim items = If(f Is Nothing, Nothing, TryCast(CType(GetType(CalveNix.frmMCBRunBilling).GetField("dgItems", Any).GetValue(f), DevExpress.XtraGrid.GridControl).DataSource, DataTable))
+                                                If items Is Nothing OrElse items.Rows.Count = 0 Then Exit Sub
                                                 runner.Stop()
-                                                Dim items = CType(CType(GetType(CalveNix.frmMCBRunBilling).GetField("dgItems", Any).GetValue(f), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
                                                 For Each r As DataRow In items.Rows
                                                     r("Selected") = True
                                                 Next
