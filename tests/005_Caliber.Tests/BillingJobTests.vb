@@ -120,7 +120,6 @@ Public Class BillingJobTests
     ' Save asks for the amount and stores no record.
     <Fact>
     Public Sub BillingRecord_FixedWithNoAmount_AsksForTheAmount_AndIsNotSaved()
-        Exec("DELETE FROM BillingRuns; DELETE FROM BillingRecordItems; DELETE FROM BillingRecords")
         SharedObjects.Globals.gUsr.AddProp("Manage Billing Records")
         Dim client As New Common_Objects.Client(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1) With {.ClientID = 1}
         Dim shown As New List(Of String)
@@ -140,7 +139,7 @@ Public Class BillingJobTests
                     End Using
                 End Sub)
         Assert.Equal({"Please enter an amount for this billing record."}, shown)
-        Assert.Equal(0L, CLng(mDB.Read("SELECT count(*) FROM BillingRecords").Rows(0)(0)))
+        Assert.Equal(0L, CLng(mDB.Read("SELECT count(*) FROM BillingRecords WHERE Name = ?", "Pool Fee").Rows(0)(0)))
     End Sub
     ' Coupons (FrmPendingCouponQueue): the queued coupon books are listed with their association,
     ' account and amount.

@@ -24,7 +24,7 @@ Public Class BillingJobTests2
         Assert.True(mDB.Data.ExecuteSQL(sql, er), er)
     End Sub
 
-    Private Shared Function Nodes(tree As DevExpress.XtraTreeList.TreeList) As IEnumerable(Of DevExpress.XtraTreeList.Nodes.TreeListNode)
+    Friend Shared Function Nodes(tree As DevExpress.XtraTreeList.TreeList) As IEnumerable(Of DevExpress.XtraTreeList.Nodes.TreeListNode)
         Return tree.GetNodeList().Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)()
     End Function
 
@@ -197,7 +197,7 @@ Public Class BillingPreviewSampleBookTests
                         f.LoadForm()
                         f.Show()
                         Dim tree = CType(Member(f, "_tvMain"), DevExpress.XtraTreeList.TreeList)
-                        Dim record = tree.GetNodeList().Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().Single(Function(n) n.GetDisplayText(0) = "Quarterly Assessment")
+                        Dim record = BillingJobTests2.Nodes(tree).Single(Function(n) n.GetDisplayText(0) = "Quarterly Assessment")
                         For Each node In {record.ParentNode, record}
                             tree.FocusedNode = node
                             tree.ContextMenuStrip.Show(tree, Drawing.Point.Empty)
