@@ -6,7 +6,8 @@
 # sample data (db/sample-data.sql) alone, so no rows of an earlier run stay beside it. Prints the
 # setting line:   eval "$(bash db/setup.sh sample)"
 set -euo pipefail
-export PGOPTIONS="-c client_min_messages=warning -c check_function_bodies=off"
+# Each statement of the files is a transaction of its own (thousands a load): its commit goes on without waiting for the disk.
+export PGOPTIONS="-c client_min_messages=warning -c check_function_bodies=off -c synchronous_commit=off"
 here="$(cd "$(dirname "$0")" && pwd)"
 line="$(bash "$here/../stubs/OleDb/start-db.sh")"
 psql_args=(-h 127.0.0.1 -p "${CALIBER_PGPORT:-55432}" -U postgres -d "${CALIBER_PGDB:-caliber}" -q -v ON_ERROR_STOP=1)
