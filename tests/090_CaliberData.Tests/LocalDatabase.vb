@@ -18,6 +18,8 @@ Public Class LocalDatabase
             Dim p As Process = Process.Start(New ProcessStartInfo("bash", IO.Path.Combine(dir, "db/setup.sh") & " sample") With {.UseShellExecute = False, .RedirectStandardOutput = True})
             Dim line As String = p.StandardOutput.ReadToEnd().Trim()
             p.WaitForExit()
+            ' The database made anew ended every connection to the one before: the pooled ones are let go.
+            Npgsql.NpgsqlConnection.ClearAllPools()
             Environment.SetEnvironmentVariable("CALIBER_PGSQL", line.Substring(line.IndexOf("'"c) + 1).TrimEnd("'"c))
         End If
         If Not LoggingService.LogService.IsInitialized Then LoggingService.LogService.InitSerilog("test", Function(k) Nothing)
