@@ -207,12 +207,10 @@ Partial Public Class frmBillingPreviewDX
                     Case -2 'Cost Per SqFt (-2)
                         'calc based on value and SqFt
                         bBTR.Amount = dAmountPerValue * xNullFunctions.iNull(xTag.SQFT, 0, True)
-                    Case -3
+                    Case -3, -5
                         ' BillingValue is used as a multiplier on the whole amount, not as a
                         ' percent. A value of 0.25 bills a quarter of the total.
-                        bBTR.Amount = dTotalAmount * xNullFunctions.decNull(xTag.BillingValue, 0, True)
-                    Case -5
-                        bBTR.Amount = dTotalAmount * xNullFunctions.decNull(xTag.BillingValue, 0, True)
+                        bBTR.Amount = bBillingRecord.Amount * xNullFunctions.decNull(xTag.BillingValue, 0, True)
                     Case Is > 0 'One of many fields
                         oPercentField = xTag.GetPercentField(bBillingRecord.CalcType)
                         ' A CalcType above zero picks the percent field of that number on each

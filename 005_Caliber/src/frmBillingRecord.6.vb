@@ -281,7 +281,7 @@ Partial Public Class frmBillingRecord
             End If
             With mCurBR
                 .ACH = chkACH.Checked
-                ' For the percent-of-revenue calc type the entered amount is stored as a fraction,
+                ' For the Percent x Billing Value calc type (-5) the entered amount is stored as a fraction,
                 ' so 5 becomes 0.05. Every other calc type stores it unchanged. A blank entry
                 ' becomes 0.
                 .Amount = If(CType(cboCalcTypes.SelectedItem, ListItem).Value <> Enums.BillingRecordCalcTypes.Post_Based_On_Percent_Of_Revenue, xNullFunctions.decNull(txtAmount.Text, 0, True, Nothing), xNullFunctions.decNull(txtAmount.Text, 0, True, Nothing) / 100)

@@ -1040,7 +1040,7 @@ Public Class Enums
         EvenDistribution = EvenDist
         Fixed_Amounts = 6
         PercentOfTotalBillingRecords = PercentBilling
-        Post_Based_On_Percent_Of_Revenue = 8
+        Post_Based_On_Percent_Of_Revenue = PercentBilling
         SquareFoot = SQFT
         [Static] = 10
     End Enum

@@ -641,9 +641,9 @@ Public Class BillingRecord
 
                                     btr.Amount = Globals.RoundCurrency(mRounding, System.Math.Round(dSQFTRent * xNullFunctions.iNull(dr("BillableSQFT")), 2))
                                     dSQFT = dSQFT + xNullFunctions.iNull(dr("BillableSQFT"))
-                                Case -3
+                                Case -3, -5
                                     ' Amount times the unit's BillingValue. 500 × 0.02 gives
-                                    ' 10.00.
+                                    ' 10.00; -5 holds its percent as a fraction (0.10 for 10%).
                                     btr.Amount = Globals.RoundCurrency(mRounding, System.Math.Round(mAmount * xNullFunctions.decNull(dr("BillingValue")), 2))
                                 Case -4
                                     ' The unit's own rental amount is used. Only the rounding
@@ -659,7 +659,7 @@ Public Class BillingRecord
                                         btr.Amount = Globals.RoundCurrency(mRounding, System.Math.Round(mAmount * System.Math.Round(xNullFunctions.decNull(drbrif("ParameterValue")) / 100, 8), 2))
                                         Exit For
                                     Next drbrif
-                                ' Checked after Is > 0, so CalcType values from -5 to -99
+                                ' Checked after Is > 0, so CalcType values from -6 to -99
                                 ' match no case and leave the amount unchanged.
                                 Case Is < -99
                                     ' One RGBRI row per child unit in this parent account's

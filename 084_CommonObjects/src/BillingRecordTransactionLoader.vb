@@ -418,7 +418,7 @@ Public Class BillingRecordTransactionLoader
                                         SQFT_frac = br.Amount / busySQFT
                                         tempBr.Amount = RoundCurrency(br.Rounding, Math.Round(CDec(SQFT_frac * iNull(row("BillableSQFT"))), 2))
                                         sqftTotal += iNull(row("BillableSQFT"))
-                                    Case -3
+                                    Case -3, -5
                                         'Client Parameter value * BR Record's Value
                                         tempBr.Amount = RoundCurrency(br.Rounding, Math.Round(CDec(br.Amount * decNull(row("BillingValue"))), 2))
                                     Case -4

@@ -1293,19 +1293,19 @@ $$;
 -- "[LoadBillingRecordTransactionItemsBulk]" (@BillingRecordIDs, @BillingItemTypes, @TAcctIDs, @PostingDates, @PostingCodeIDs,
 -- @Amounts, @ClientIDs) -> "BRI": LoadBillingRecordTransactionItems of each record, with the keys sent (BillingRecordID,
 -- BillingItemTypeID, AccountID, PostingCodeID) and the home's billing values the calculation types read.
+DROP FUNCTION IF EXISTS LoadBillingRecordTransactionItemsBulk(integer[], integer[], integer[], timestamp[], integer[], numeric[], integer[]);
 CREATE OR REPLACE FUNCTION LoadBillingRecordTransactionItemsBulk(p_BillingRecordIDs integer[], p_BillingItemTypes integer[], p_TAcctIDs integer[],
   p_PostingDates timestamp[], p_PostingCodeIDs integer[], p_Amounts numeric[], p_ClientIDs integer[])
 RETURNS TABLE (SourceID integer, UnitID integer, UnitAccountID integer, UnitAccountNumber varchar,
   UnitNumber varchar, LotNumber integer, UnitAddress varchar, OwnerID integer, OwnerName varchar, ClientID integer, ClientName varchar, ClientCode varchar,
   GroupName varchar, GroupCode varchar, BillingRecordName varchar, BillingRecordDescription text, LineItemDescription varchar, Amount numeric,
   PostingDate timestamp, RefNumber varchar, TAcctID integer, TAcctName varchar, CostCenterID integer, CostCenter varchar, PCCostCenterID integer,
-  PCCostCenter varchar, ARBasis integer, HOld boolean, BillingRecordID integer, BillingItemTypeID integer, AccountID integer, PostingCodeID integer,
-  BillableSQFT integer, BillingValue numeric, RentalAmount numeric)
+  PCCostCenter varchar, ARBasis integer, HOld boolean, BillableSQFT integer, BillingValue numeric, RentalAmount numeric,
+  BillingRecordID integer, BillingItemTypeID integer, AccountID integer, PostingCodeID integer)
 LANGUAGE sql STABLE AS $$
-  SELECT t.*, r.id, r.itemtype, r.tacct, r.pcode, COALESCE(u.BillableSQFT, 0), COALESCE(u.BillingValue, 0), COALESCE(u.RentalAmount, 0)
+  SELECT t.*, r.id, r.itemtype, r.tacct, r.pcode
   FROM unnest($1, $2, $3, $4, $5, $6, $7) WITH ORDINALITY AS r(id, itemtype, tacct, pdate, pcode, amount, client, n)
   CROSS JOIN LATERAL LoadBillingRecordTransactionItems(r.id, r.itemtype, r.tacct, r.pdate, r.pcode, r.amount, r.client) t
-  LEFT JOIN Units u ON u.UnitID = t.UnitID
   ORDER BY r.n, t.UnitNumber, t.UnitID
 $$;
 

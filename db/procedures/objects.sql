@@ -3451,13 +3451,15 @@ $$;
 -- ===== Billing record lines =====
 
 -- The charge line each home of a billing record gets: the home's current account, owner and the record's
--- posting code, cost center and transaction account (what BillingTransactionRecord reads).
+-- posting code, cost center and transaction account (what BillingTransactionRecord reads), with the home's billing
+-- values the calculation types read.
+DROP FUNCTION IF EXISTS LoadBillingRecordTransactionItems(integer, integer, integer, timestamp, integer, numeric, integer);
 CREATE OR REPLACE FUNCTION LoadBillingRecordTransactionItems(p_BillingRecordID integer, p_BilledItemType integer, p_TAcctID integer, p_PostingDate timestamp,
   p_PostingCodeID integer, p_Amount numeric, p_ClientID integer) RETURNS TABLE (SourceID integer, UnitID integer, UnitAccountID integer, UnitAccountNumber varchar,
   UnitNumber varchar, LotNumber integer, UnitAddress varchar, OwnerID integer, OwnerName varchar, ClientID integer, ClientName varchar, ClientCode varchar,
   GroupName varchar, GroupCode varchar, BillingRecordName varchar, BillingRecordDescription text, LineItemDescription varchar, Amount numeric,
   PostingDate timestamp, RefNumber varchar, TAcctID integer, TAcctName varchar, CostCenterID integer, CostCenter varchar, PCCostCenterID integer,
-  PCCostCenter varchar, ARBasis integer, HOld boolean)
+  PCCostCenter varchar, ARBasis integer, HOld boolean, BillableSQFT integer, BillingValue numeric, RentalAmount numeric)
 LANGUAGE sql STABLE AS $$
   SELECT br.BillingRecordID, u.UnitID, ua.UnitAccountID, ua.AccountNumber::varchar, u.UnitNumber::varchar, u.LotNumber, u.Address1::varchar,
          ct.ContactID, ct.DisplayName::varchar, c.ClientID, c.ClientName::varchar, c.ClientCode::varchar, g.GroupName::varchar, g.GroupCode::varchar,
@@ -3465,7 +3467,7 @@ LANGUAGE sql STABLE AS $$
          coalesce(nullif($3, 0), br.TacctID), (SELECT t.TAcctName::varchar FROM TransactionAccounts t WHERE t.TAcctID = coalesce(nullif($3, 0), br.TacctID)),
          br.CostCenterID, (SELECT cc.CostCenterName::varchar FROM CostCenters cc WHERE cc.CostCenterID = br.CostCenterID),
          pc.CostCenterID, (SELECT cc.CostCenterName::varchar FROM CostCenters cc WHERE cc.CostCenterID = pc.CostCenterID),
-         c.ARBasis, ua.Hold
+         c.ARBasis, ua.Hold, COALESCE(u.BillableSQFT, 0), COALESCE(u.BillingValue, 0), COALESCE(u.RentalAmount, 0)
   FROM BillingRecords br JOIN BillingRecordItems i ON i.BillingRecordID = br.BillingRecordID
   JOIN Units u ON u.UnitID = i.UnitID AND NOT u.IsDeleted
   JOIN Clients c ON c.ClientID = u.ClientID
@@ -3479,12 +3481,13 @@ LANGUAGE sql STABLE AS $$
 $$;
 
 -- BillingRecordShort: "EXEC LoadBillingRecordTransactionItemsShort <BillingRecordID>, <BilledItemType>, <TAcctID>, <Amount>".
+DROP FUNCTION IF EXISTS LoadBillingRecordTransactionItemsShort(integer, integer, integer, numeric);
 CREATE OR REPLACE FUNCTION LoadBillingRecordTransactionItemsShort(p_BillingRecordID integer, p_BilledItemType integer, p_TAcctID integer, p_Amount numeric)
 RETURNS TABLE (SourceID integer, UnitID integer, UnitAccountID integer, UnitAccountNumber varchar,
   UnitNumber varchar, LotNumber integer, UnitAddress varchar, OwnerID integer, OwnerName varchar, ClientID integer, ClientName varchar, ClientCode varchar,
   GroupName varchar, GroupCode varchar, BillingRecordName varchar, BillingRecordDescription text, LineItemDescription varchar, Amount numeric,
   PostingDate timestamp, RefNumber varchar, TAcctID integer, TAcctName varchar, CostCenterID integer, CostCenter varchar, PCCostCenterID integer,
-  PCCostCenter varchar, ARBasis integer, HOld boolean)
+  PCCostCenter varchar, ARBasis integer, HOld boolean, BillableSQFT integer, BillingValue numeric, RentalAmount numeric)
 LANGUAGE sql STABLE AS $$
   SELECT * FROM LoadBillingRecordTransactionItems($1, $2, $3, NULL, 0, $4, 0)
 $$;

@@ -127,6 +127,62 @@ Public Class BillingJobTests2
         Assert.Equal(3, previewed)
     End Sub
 
+    ' Billing record (frmBillingRecord): a Percent x Billing Value record of 10 saved, opened again with
+    ' Edit shows 10.00, and its Preview Next Run bills each home 10% of its billing value.
+    <Fact>
+    Public Sub BillingRecord_PercentOfBillingValue_OpensAsTyped_AndPreviewsThatPercentOfEachHomesValue()
+        Exec("DELETE FROM BillingRuns; DELETE FROM BillingRecordItems; DELETE FROM BillingRecords;" &
+             "UPDATE Units SET BillingValue = 1000 + 500 * UnitID WHERE ClientID = 1")
+        SharedObjects.Globals.gUsr.AddProp("Manage Billing Records")
+        Dim client As New Common_Objects.Client(mDB.Data.ConnectionString, mDB.Data.URL, mDB.Data.ConnectionType, 1) With {.ClientID = 1}
+        Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(client)
+        Dim shown As String = "", billed As New Dictionary(Of String, String)
+        Dim edit As Windows.Forms.Form = Nothing
+        Sta.Run(Sub()
+                    Using closer As New Windows.Forms.Timer With {.Interval = 300, .Enabled = True}, f As New Caliber.frmBillingRecord(),
+                          host As New Windows.Forms.Form(), list As New Caliber.frmBillingRecords()
+                        AddHandler closer.Tick, Sub()
+                                                    For Each m In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(d) d.Modal).ToList()
+                                                        If TypeOf m Is Caliber.frmBillingPreviewDX Then
+                                                            Dim rows = CType(Member(m, "dgMain"), ControlsLib.DJDataGridView)
+                                                            For Each r In rows.AllRows
+                                                                billed(CStr(rows.GetCellValue(r, 6))) = CStr(rows.GetCellValue(r, 14))
+                                                            Next
+                                                        End If
+                                                        If TypeOf m Is Caliber.frmBillingRecord AndAlso edit Is Nothing Then
+                                                            edit = m
+                                                            shown = Member(m, "txtAmount").Text
+                                                            m.BeginInvoke(New Action(Sub()
+                                                                                         Click(m, "bbiPreview")
+                                                                                         m.Close()
+                                                                                     End Sub))
+                                                        ElseIf m IsNot edit Then
+                                                            m.Close()
+                                                        End If
+                                                    Next
+                                                End Sub
+                        f.LoadForm(client, Nothing)
+                        f.Show()
+                        Click(f, "bbiSelectAll")
+                        Member(f, "cboCalcTypes").Text = "Percent x Billing Value"
+                        Member(f, "txtName").Text = "Gate Percent"
+                        Member(f, "cboPostingCodes").Text = "ASMT"
+                        Member(f, "cboTransactionAccounts").Text = "Assessments"
+                        Member(f, "txtAmount").Text = "10"
+                        Click(f, "btnSave")
+                        host.Controls.Add(list)
+                        host.Show()
+                        list.LoadForm()
+                        WaitFor(Function() list.LoadedInitial)
+                        Dim grid = CType(Member(list, "dgMain"), ControlsLib.DJDataGridView)
+                        grid.SelectRow(grid.AllRows.Single(Function(r) CStr(grid.GetCellValue(r, 0)) = "Gate Percent"))
+                        Click(list, "tsbEdit")
+                    End Using
+                End Sub)
+        Assert.Equal("10.00", shown)
+        Assert.Equal({"$150.00", "$200.00", "$250.00"}, {"12 Willow Ln", "14 Willow Ln", "16 Willow Ln"}.Select(Function(a) If(billed.ContainsKey(a), billed(a), "")).ToArray())
+    End Sub
+
     ' Statements (StatementDataLoader): the period is read in slices; the lines keep the balance
     ' brought forward of the first slice, every entry, and the ending balance of the last slice.
     <Fact>
