@@ -341,24 +341,31 @@ namespace DevExpress.XtraBars.Docking
             }
             if (FloatForm != null) { FloatForm.Controls.Remove(this); FloatForm.Hide(); }
             if (form == null) { SetDock(ToWinForms(dock)); base.Visible = visibility != DockVisibility.Hidden; return; }
-            if (visibility == DockVisibility.AutoHide && dock != DockingStyle.Fill)
+            // The form lays the panel out once its new state is whole: laid out step by step (its tab leaving the strip,
+            // its side, size, visibility, z-order), each step would resize the other panels of its side on the way.
+            form.SuspendLayout();
+            try
             {
-                var strip = Manager.GetAutoHideContainer(dock);
-                if (Parent != form) { Parent?.Controls.Remove(this); form.Controls.Add(this); }
-                strip?.Controls.Remove(StripButton);
-                strip?.Controls.Add(StripButton);
-                StripButton.Text = Text;
-                slidOpen = false;
+                if (visibility == DockVisibility.AutoHide && dock != DockingStyle.Fill)
+                {
+                    var strip = Manager.GetAutoHideContainer(dock);
+                    if (Parent != form) { Parent?.Controls.Remove(this); form.Controls.Add(this); }
+                    strip?.Controls.Remove(StripButton);
+                    strip?.Controls.Add(StripButton);
+                    StripButton.Text = Text;
+                    slidOpen = false;
+                }
+                else
+                {
+                    StripButton.Parent?.Controls.Remove(StripButton);
+                    if (Parent != form) { Parent?.Controls.Remove(this); form.Controls.Add(this); }
+                }
+                SetDock(ToWinForms(dock));
+                ApplySize();
+                base.Visible = visibility == DockVisibility.Visible || visibility == DockVisibility.AutoHide && slidOpen;
+                Manager.KeepOuterControls();
             }
-            else
-            {
-                StripButton.Parent?.Controls.Remove(StripButton);
-                if (Parent != form) { Parent?.Controls.Remove(this); form.Controls.Add(this); }
-            }
-            SetDock(ToWinForms(dock));
-            ApplySize();
-            base.Visible = visibility == DockVisibility.Visible || visibility == DockVisibility.AutoHide && slidOpen;
-            Manager.KeepOuterControls();
+            finally { form.ResumeLayout(); }
         }
 
         Button stripButton;
@@ -375,12 +382,13 @@ namespace DevExpress.XtraBars.Docking
         }
 
         bool fitted;
+        int fitLength = -1;
         /// <summary>The panel's own length across its side (its width on the left or right, else its height).</summary>
         internal int OwnLength => dock == DockingStyle.Left || dock == DockingStyle.Right ? fullSize.Width : fullSize.Height;
         /// <summary>Gives the panel the length its side has room for, keeping its own size.</summary>
         internal void FitTo(int length)
         {
-            fitted = true;
+            fitted = true; fitLength = length;
             if (dock == DockingStyle.Left || dock == DockingStyle.Right) base.Width = length; else base.Height = length;
             fitted = false;
         }
@@ -395,8 +403,9 @@ namespace DevExpress.XtraBars.Docking
         {
             base.OnSizeChanged(e);
             if (fitted) return;
-            if (dock == DockingStyle.Left || dock == DockingStyle.Right) fullSize.Width = Width;
-            else if (dock == DockingStyle.Top || dock == DockingStyle.Bottom) fullSize.Height = Height;
+            // A length the side gave it (the form's layout changing only its other side) stays not its own.
+            if (dock == DockingStyle.Left || dock == DockingStyle.Right) { if (Width != fitLength) fullSize.Width = Width; }
+            else if (dock == DockingStyle.Top || dock == DockingStyle.Bottom) { if (Height != fitLength) fullSize.Height = Height; }
             else if (dock == DockingStyle.Float) fullSize = Size;
         }
 
