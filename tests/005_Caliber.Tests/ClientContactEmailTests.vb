@@ -56,6 +56,8 @@ Public Class ClientContactEmailTests
                             Application.DoEvents()
                         Loop
                         f.tsbEdit.PerformClick()
+                        ' the contacts listed anew after the Save (on the form's load worker) before the form is closed
+                        WaitFor(Function() Not Field(Of Control)(f, "lblProgress").Visible)
                     End Using
                 End Sub)
         Dim stored = mDB.Read("SELECT e.Email FROM Emails e JOIN ClientContacts cc ON e.RefType = 25 AND e.RefID = cc.ClientContactID WHERE cc.Name = ? ORDER BY e.EmailID", "Linda Park")

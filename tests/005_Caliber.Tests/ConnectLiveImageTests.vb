@@ -39,6 +39,12 @@ Public Class ConnectLiveImageTests
         Return id
     End Function
 
+    ' The ledger still loading: until its Load's "Loading Transactions." dialog has closed (a timer's tick in
+    ' that dialog's message loop would act on it, where a user can't, and leave that dialog open).
+    Private Shared Function Loading(ledger As Form) As Boolean
+        Return CBool(Member(ledger, "mbFormLoading"))
+    End Function
+
     ' Right-click on the ledger's row of the payment, as the grid selects it.
     Private Shared Sub RightClick(ledger As Form, id As Integer)
         Dim i = CType(Member(ledger, "ARTCollection"), ArrayList).Cast(Of Common_Objects.ARTransaction)().ToList().FindIndex(Function(t) t.ID = id)
@@ -66,7 +72,7 @@ Public Class ConnectLiveImageTests
                     Using host As New Form(), summary As New Caliber.frmUnitAccountTransactionAccounts(), ticker As New Timer With {.Interval = 300, .Enabled = True}
                         AddHandler ticker.Tick, Sub()
                                                     Dim d = Application.OpenForms.OfType(Of Caliber.frmTransactionAccount)().FirstOrDefault(Function(f) f.Visible)
-                                                    If d Is Nothing OrElse started OrElse Member(d, "SourceDT") Is Nothing Then Return
+                                                    If d Is Nothing OrElse started OrElse Loading(d) Then Return
                                                     started = True
                                                     RightClick(d, id)
                                                     offered = CType(Member(d, "ViewCouponToolStripMenuItem"), ToolStripMenuItem).Available
@@ -101,7 +107,7 @@ Public Class ConnectLiveImageTests
                     Using host As New Form(), summary As New Caliber.frmUnitAccountTransactionAccounts(), ticker As New Timer With {.Interval = 300, .Enabled = True}
                         AddHandler ticker.Tick, Sub()
                                                     Dim d = Application.OpenForms.OfType(Of Caliber.frmRentalUnitTransactionAccount)().FirstOrDefault(Function(f) f.Visible)
-                                                    If d Is Nothing OrElse started OrElse CType(Member(d, "lblTodaysBal"), Control).Text.Contains("9,999.99") Then Return
+                                                    If d Is Nothing OrElse started OrElse Loading(d) Then Return
                                                     started = True
                                                     RightClick(d, id)
                                                     check = CType(Member(d, "ViewCheckToolStripMenuItem"), ToolStripMenuItem).Available
@@ -118,9 +124,15 @@ Public Class ConnectLiveImageTests
                         host.Controls.Add(summary)
                         host.Show()
                         summary.SelectUnitAccount()
-                        Dim grid = CType(Member(summary, "dgMain"), ControlsLib.DJDataGridView)
-                        grid.SelectRow(grid.AllRows(0))
-                        summary.GetType().GetMethod("dgMain_CellDoubleClick", Any).Invoke(summary, {Nothing, Nothing})
+                        ' The user double-clicks the owner account's row.
+                        Dim grid = CType(Member(summary, "dgMain"), Control).Controls.OfType(Of DataGridView)().Single()
+                        Dim cell = grid.GetCellDisplayRectangle(0, 0, False)
+                        For Each clicks In {1, 2} ' as the window system hands the grid a double click
+                            Dim at As New MouseEventArgs(MouseButtons.Left, clicks, cell.Left + cell.Width \ 2, cell.Top + cell.Height \ 2, 0)
+                            For Each m In {"OnMouseDown", If(clicks = 1, "OnClick", "OnDoubleClick"), If(clicks = 1, "OnMouseClick", "OnMouseDoubleClick"), "OnMouseUp"}
+                                GetType(Control).GetMethod(m, Any).Invoke(grid, {at})
+                            Next
+                        Next
                     End Using
                 End Sub)
         Assert.True(check)
