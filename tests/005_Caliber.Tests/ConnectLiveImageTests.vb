@@ -71,7 +71,8 @@ Public Class ConnectLiveImageTests
                     Caliber.Globals.gCore.CurrentUnitAccount.LoadUnit("")
                     Using host As New Form(), summary As New Caliber.frmUnitAccountTransactionAccounts(), ticker As New Timer With {.Interval = 300, .Enabled = True}
                         AddHandler ticker.Tick, Sub()
-                                                    Dim d = Application.OpenForms.OfType(Of Caliber.frmTransactionAccount)().FirstOrDefault(Function(f) f.Visible)
+                                                    ' this test's ledger (a window of an earlier test stays listed on its own thread)
+                                                    Dim d = Application.OpenForms.OfType(Of Caliber.frmTransactionAccount)().FirstOrDefault(Function(f) f.Visible AndAlso Not f.InvokeRequired)
                                                     If d Is Nothing OrElse started OrElse Loading(d) Then Return
                                                     started = True
                                                     RightClick(d, id)
@@ -106,7 +107,8 @@ Public Class ConnectLiveImageTests
                     Caliber.Globals.gCore.CurrentUnitAccount = Common_Objects.CommonFunctions.LoadUnitAccount(4)
                     Using host As New Form(), summary As New Caliber.frmUnitAccountTransactionAccounts(), ticker As New Timer With {.Interval = 300, .Enabled = True}
                         AddHandler ticker.Tick, Sub()
-                                                    Dim d = Application.OpenForms.OfType(Of Caliber.frmRentalUnitTransactionAccount)().FirstOrDefault(Function(f) f.Visible)
+                                                    ' this test's ledger (a window of an earlier test stays listed on its own thread)
+                                                    Dim d = Application.OpenForms.OfType(Of Caliber.frmRentalUnitTransactionAccount)().FirstOrDefault(Function(f) f.Visible AndAlso Not f.InvokeRequired)
                                                     If d Is Nothing OrElse started OrElse Loading(d) Then Return
                                                     started = True
                                                     RightClick(d, id)
