@@ -860,7 +860,8 @@ namespace DevExpress.XtraEditors
         /// <summary>Declared here as well: Mono's WinForms lacks the .NET 4.7 event (its DPI never changes).</summary>
         public new event EventHandler DpiChangedBeforeParent;
         /// <summary>The thread that made the form's window. .NET answers InvokeRequired by the window's thread; Mono's
-        /// WinForms may answer false on a worker thread, and Invoke then runs the call there: Invoke marshals by it.</summary>
+        /// WinForms may answer false on a worker thread, and Invoke then runs the call there: Invoke marshals by it. Where
+        /// that thread has ended, Invoke throws as .NET does (Mono's would wait for it forever).</summary>
         System.Threading.Thread windowThread;
         protected override void OnHandleCreated(EventArgs e)
         {
@@ -868,7 +869,8 @@ namespace DevExpress.XtraEditors
             base.OnHandleCreated(e);
         }
         internal bool OffWindowThread => IsHandleCreated && windowThread != null && windowThread.IsAlive && windowThread != System.Threading.Thread.CurrentThread;
-        public new object Invoke(Delegate method, params object[] args) => OffWindowThread ? EndInvoke(BeginInvoke(method, args)) : base.Invoke(method, args);
+        public new object Invoke(Delegate method, params object[] args) => OffWindowThread ? EndInvoke(BeginInvoke(method, args))
+            : IsHandleCreated && windowThread?.IsAlive == false ? throw new InvalidAsynchronousStateException("The form's thread has ended.") : base.Invoke(method, args);
     }
 
     /// <summary>A user control of the suite; a WinForms UserControl.</summary>

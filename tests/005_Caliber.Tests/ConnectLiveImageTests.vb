@@ -39,12 +39,6 @@ Public Class ConnectLiveImageTests
         Return id
     End Function
 
-    ' The ledger still loading: until its Load's "Loading Transactions." dialog has closed (a timer's tick in
-    ' that dialog's message loop would act on it, where a user can't, and leave that dialog open).
-    Private Shared Function Loading(ledger As Form) As Boolean
-        Return CBool(Member(ledger, "mbFormLoading"))
-    End Function
-
     ' Right-click on the ledger's row of the payment, as the grid selects it.
     Private Shared Sub RightClick(ledger As Form, id As Integer)
         Dim i = CType(Member(ledger, "ARTCollection"), ArrayList).Cast(Of Common_Objects.ARTransaction)().ToList().FindIndex(Function(t) t.ID = id)

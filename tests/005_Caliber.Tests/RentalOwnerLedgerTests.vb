@@ -20,26 +20,30 @@ Public Class RentalOwnerLedgerTests
         Caliber.Globals.gDepositSettings = New Common_Objects.DepositSettings()
     End Sub
 
+    ' This test's ledger once its load is done (a window of an earlier test stays listed on its own thread); it is
+    ' closed before it is read, as a tick that throws stops its timer for good and would leave the ledger open.
+    Private Shared Function Ledger() As Form
+        Return Application.OpenForms.OfType(Of Caliber.frmRentalUnitTransactionAccount)().FirstOrDefault(Function(f) f.Visible AndAlso Not f.InvokeRequired AndAlso Not Loading(f))
+    End Function
+
     ' The rental owner ledger (Harbor View Rentals, HVR-0102's Accounting Summary, its
     ' account opened): its $200.00 charge is listed and the balance line shows it.
     <Fact>
     Public Sub RentalOwnerLedger_ListsTheChargeAndItsBalance()
-        Dim rows As Integer = -1, balance As String = "", ticks As Integer = 0
+        Dim rows As Integer = -1, balance As String = ""
         Sta.Run(Sub()
                     Caliber.Globals.fMain = New Caliber.frmMain()
                     Caliber.Globals.gCore.LoadStubs()
                     Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(Caliber.Globals.gCore.Clients.Cast(Of Common_Objects.Client)().First(Function(c) c.ClientID = 2))
                     Caliber.Globals.gCore.CurrentUnitAccount = Common_Objects.CommonFunctions.LoadUnitAccount(5)
-                    Using host As New Form(), summary As New Caliber.frmUnitAccountTransactionAccounts(),
-                          closing As Timer = Closer(Sub()
-                                                        Dim d = Application.OpenForms.OfType(Of Caliber.frmRentalUnitTransactionAccount)().FirstOrDefault(Function(f) f.Visible)
-                                                        If d Is Nothing Then Return
-                                                        ticks += 1
-                                                        If CType(Member(d, "lblTodaysBal"), Control).Text.Contains("9,999.99") AndAlso ticks < 40 Then Return
-                                                        rows = CType(Member(d, "SourceDT"), DataTable).Rows.Count
-                                                        balance = CType(Member(d, "lblTodaysBal"), Control).Text
-                                                        d.Close()
-                                                    End Sub)
+                    Using host As New Form(), summary As New Caliber.frmUnitAccountTransactionAccounts(), ticker As New Timer With {.Interval = 300, .Enabled = True}
+                        AddHandler ticker.Tick, Sub()
+                                                    Dim d = Ledger()
+                                                    If d Is Nothing Then Return
+                                                    d.Close()
+                                                    rows = CType(Member(d, "SourceDT"), DataTable).Rows.Count
+                                                    balance = CType(Member(d, "lblTodaysBal"), Control).Text
+                                                End Sub
                         host.Controls.Add(summary)
                         host.Show()
                         summary.SelectUnitAccount()
@@ -56,22 +60,20 @@ Public Class RentalOwnerLedgerTests
     ' charge not fully paid red, the payment with an unapplied balance green.
     <Fact>
     Public Sub RentalOwnerLedger_ColoursTheUnpaidChargeRed_AndTheUnappliedPaymentGreen()
-        Dim shown As String() = Nothing, ticks As Integer = 0
+        Dim shown As String() = Nothing
         Sta.Run(Sub()
                     Caliber.Globals.fMain = New Caliber.frmMain()
                     Caliber.Globals.gCore.LoadStubs()
                     Caliber.Globals.gCore.SetCurrentDataHierarchyObjects(Caliber.Globals.gCore.Clients.Cast(Of Common_Objects.Client)().First(Function(c) c.ClientID = 2))
                     Caliber.Globals.gCore.CurrentUnitAccount = Common_Objects.CommonFunctions.LoadUnitAccount(4)
-                    Using host As New Form(), summary As New Caliber.frmUnitAccountTransactionAccounts(),
-                          closing As Timer = Closer(Sub()
-                                                        Dim d = Application.OpenForms.OfType(Of Caliber.frmRentalUnitTransactionAccount)().FirstOrDefault(Function(f) f.Visible)
-                                                        If d Is Nothing Then Return
-                                                        ticks += 1
-                                                        If CType(Member(d, "lblTodaysBal"), Control).Text.Contains("9,999.99") AndAlso ticks < 40 Then Return
-                                                        Dim arts = CType(Member(d, "ARTCollection"), ArrayList), colours = CType(Member(d, "CustomColors"), ArrayList)
-                                                        shown = Enumerable.Range(0, arts.Count).Select(Function(i) $"{arts(i).Description} {arts(i).Amount:0.##} {If(colours(i) = Drawing.Color.Transparent, "plain", If(colours(i).R > colours(i).G, "red", "green"))}").ToArray()
-                                                        d.Close()
-                                                    End Sub)
+                    Using host As New Form(), summary As New Caliber.frmUnitAccountTransactionAccounts(), ticker As New Timer With {.Interval = 300, .Enabled = True}
+                        AddHandler ticker.Tick, Sub()
+                                                    Dim d = Ledger()
+                                                    If d Is Nothing Then Return
+                                                    d.Close()
+                                                    Dim arts = CType(Member(d, "ARTCollection"), ArrayList), colours = CType(Member(d, "CustomColors"), ArrayList)
+                                                    shown = Enumerable.Range(0, arts.Count).Select(Function(i) $"{arts(i).Description} {arts(i).Amount:0.##} {If(colours(i) = Drawing.Color.Transparent, "plain", If(colours(i).R > colours(i).G, "red", "green"))}").ToArray()
+                                                End Sub
                         host.Controls.Add(summary)
                         host.Show()
                         summary.SelectUnitAccount()

@@ -146,6 +146,12 @@ Public Module Sta
         Return t
     End Function
 
+    ' A ledger still loading: until its Load's "Loading Transactions." dialog has closed (a timer's tick in
+    ' that dialog's message loop would act on it, where a user can't, and leave that dialog open).
+    Public Function Loading(ledger As Form) As Boolean
+        Return CBool(Member(ledger, "mbFormLoading"))
+    End Function
+
     ' A timer (300 ms) that closes the status windows the jobs show, then runs also.
     Public Function Closer(Optional also As Action = Nothing) As Timer
         Dim t As New Timer With {.Interval = 300, .Enabled = True}
