@@ -61,6 +61,8 @@ Public Class StartScriptTests
             p.StandardOutput.ReadToEnd()
             Assert.True(p.WaitForExit(180000), errors.Result)
         End Using
+        ' start.sh made the sample book's database anew, which ended this process's pooled connections to the one before.
+        Npgsql.NpgsqlConnection.ClearAllPools()
         Dim seen = IO.File.ReadAllLines(IO.Path.Combine(dir, "seen"))
         Assert.Equal(":64", seen(0))
         ' The program's data object as it starts, in the user's environment.
