@@ -65,9 +65,8 @@ Public Class ConnectLiveImageTests
                     Caliber.Globals.gCore.CurrentUnitAccount.LoadUnit("")
                     Using host As New Form(), summary As New Caliber.frmUnitAccountTransactionAccounts(), ticker As New Timer With {.Interval = 300, .Enabled = True}
                         AddHandler ticker.Tick, Sub()
-                                                    ' this test's ledger (a window of an earlier test stays listed on its own thread)
-                                                    Dim d = Application.OpenForms.OfType(Of Caliber.frmTransactionAccount)().FirstOrDefault(Function(f) f.Visible AndAlso Not f.InvokeRequired)
-                                                    If d Is Nothing OrElse started OrElse Loading(d) Then Return
+                                                    Dim d = LoadedLedger(Of Caliber.frmTransactionAccount)()
+                                                    If d Is Nothing OrElse started Then Return
                                                     started = True
                                                     RightClick(d, id)
                                                     offered = CType(Member(d, "ViewCouponToolStripMenuItem"), ToolStripMenuItem).Available
@@ -101,9 +100,8 @@ Public Class ConnectLiveImageTests
                     Caliber.Globals.gCore.CurrentUnitAccount = Common_Objects.CommonFunctions.LoadUnitAccount(4)
                     Using host As New Form(), summary As New Caliber.frmUnitAccountTransactionAccounts(), ticker As New Timer With {.Interval = 300, .Enabled = True}
                         AddHandler ticker.Tick, Sub()
-                                                    ' this test's ledger (a window of an earlier test stays listed on its own thread)
-                                                    Dim d = Application.OpenForms.OfType(Of Caliber.frmRentalUnitTransactionAccount)().FirstOrDefault(Function(f) f.Visible AndAlso Not f.InvokeRequired)
-                                                    If d Is Nothing OrElse started OrElse Loading(d) Then Return
+                                                    Dim d = LoadedLedger(Of Caliber.frmRentalUnitTransactionAccount)()
+                                                    If d Is Nothing OrElse started Then Return
                                                     started = True
                                                     RightClick(d, id)
                                                     check = CType(Member(d, "ViewCheckToolStripMenuItem"), ToolStripMenuItem).Available

@@ -20,12 +20,6 @@ Public Class RentalOwnerLedgerTests
         Caliber.Globals.gDepositSettings = New Common_Objects.DepositSettings()
     End Sub
 
-    ' This test's ledger once its load is done (a window of an earlier test stays listed on its own thread); it is
-    ' closed before it is read, as a tick that throws stops its timer for good and would leave the ledger open.
-    Private Shared Function Ledger() As Form
-        Return Application.OpenForms.OfType(Of Caliber.frmRentalUnitTransactionAccount)().FirstOrDefault(Function(f) f.Visible AndAlso Not f.InvokeRequired AndAlso Not Loading(f))
-    End Function
-
     ' The rental owner ledger (Harbor View Rentals, HVR-0102's Accounting Summary, its
     ' account opened): its $200.00 charge is listed and the balance line shows it.
     <Fact>
@@ -38,8 +32,9 @@ Public Class RentalOwnerLedgerTests
                     Caliber.Globals.gCore.CurrentUnitAccount = Common_Objects.CommonFunctions.LoadUnitAccount(5)
                     Using host As New Form(), summary As New Caliber.frmUnitAccountTransactionAccounts(), ticker As New Timer With {.Interval = 300, .Enabled = True}
                         AddHandler ticker.Tick, Sub()
-                                                    Dim d = Ledger()
+                                                    Dim d = LoadedLedger(Of Caliber.frmRentalUnitTransactionAccount)()
                                                     If d Is Nothing Then Return
+                                                    ' closed before it is read: a tick that throws stops its timer for good and would leave the ledger open
                                                     d.Close()
                                                     rows = CType(Member(d, "SourceDT"), DataTable).Rows.Count
                                                     balance = CType(Member(d, "lblTodaysBal"), Control).Text
@@ -68,7 +63,7 @@ Public Class RentalOwnerLedgerTests
                     Caliber.Globals.gCore.CurrentUnitAccount = Common_Objects.CommonFunctions.LoadUnitAccount(4)
                     Using host As New Form(), summary As New Caliber.frmUnitAccountTransactionAccounts(), ticker As New Timer With {.Interval = 300, .Enabled = True}
                         AddHandler ticker.Tick, Sub()
-                                                    Dim d = Ledger()
+                                                    Dim d = LoadedLedger(Of Caliber.frmRentalUnitTransactionAccount)()
                                                     If d Is Nothing Then Return
                                                     d.Close()
                                                     Dim arts = CType(Member(d, "ARTCollection"), ArrayList), colours = CType(Member(d, "CustomColors"), ArrayList)

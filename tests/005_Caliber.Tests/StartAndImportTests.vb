@@ -146,10 +146,11 @@ Public Module Sta
         Return t
     End Function
 
-    ' A ledger still loading: until its Load's "Loading Transactions." dialog has closed (a timer's tick in
-    ' that dialog's message loop would act on it, where a user can't, and leave that dialog open).
-    Public Function Loading(ledger As Form) As Boolean
-        Return CBool(Member(ledger, "mbFormLoading"))
+    ' This test's ledger, shown on its thread (a window of an earlier test stays listed on its own thread), once its
+    ' Load's "Loading Transactions." dialog has closed (a timer's tick in that dialog's message loop would act on it,
+    ' where a user can't, and leave that dialog open).
+    Public Function LoadedLedger(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible AndAlso Not f.InvokeRequired AndAlso Not CBool(Member(f, "mbFormLoading")))
     End Function
 
     ' A timer (300 ms) that closes the status windows the jobs show, then runs also.
