@@ -31,9 +31,6 @@ namespace APBusiness.Models
 
             if (dr["CurrentAmount"] != null && dr["CurrentAmount"].GetType() != typeof(System.DBNull))
             {
-                // When a current amount is present, BudgetSet is set back to false, even if a
-                // budget amount was read above.
-                this.BudgetSet = false;
                 this.CurrentAmount = (decimal)dr["CurrentAmount"];
             }
         }
