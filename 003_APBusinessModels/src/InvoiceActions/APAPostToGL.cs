@@ -66,8 +66,8 @@ namespace APBusiness.Models.InvoiceActions
 
         /// <summary>
         /// Posts the reverse of the original action's GL transaction as a new transaction, and
-        /// records that transaction's ID on newAction. The first three failures are reported
-        /// through helper or by an early return.
+        /// records that transaction's ID on newAction. Failures after the original transaction is
+        /// found are reported through helper or by an early return.
         /// </summary>
         public void PostReversal(object oInvoice, object oAppConnObj, object oOrgAction, object oNewAction, object oHelper)
         {
@@ -136,7 +136,7 @@ namespace APBusiness.Models.InvoiceActions
                 oRecord.Description = "[REVERSAL] - " + oRecord.Description;
                 int iGLRecordID = 0;
 
-                o2.SaveGLRecord(oRecord.GLID,
+                if (!o2.SaveGLRecord(oRecord.GLID,
                     oRecord.ClientID,
                     oRecord.TransactionID,
                     oRecord.Account.AccountID,
@@ -149,7 +149,12 @@ namespace APBusiness.Models.InvoiceActions
                     oRecord.Reconciled,
                     oRecord.ReconcileID,
                     oRecord.LongDescription,
-                    false, ref iGLRecordID, ref sMessage);
+                    false, ref iGLRecordID, ref sMessage))
+                {
+                    helper.SomethingWrong = true;
+                    helper.Message = sMessage;
+                    return;
+                }
 
                 oRecord.GLID = iGLRecordID;
             }
