@@ -42,7 +42,7 @@ namespace APBusiness.Models.Payments
         #endregion
         /// <summary>
         /// Returns a blank check-sized bitmap with the embedded void image centered on it; the
-        /// check's own contents are not drawn. Any failure is swallowed, so the result can be null.
+        /// check's own contents are not drawn. On any failure the result is null.
         /// </summary>
         public override Bitmap VoidedCheckImage(int res)
         {
@@ -53,20 +53,28 @@ namespace APBusiness.Models.Payments
                 int h = Check.Image.Height;
                 GC.Collect();
                 img1 = new Bitmap(w, h);
-                Graphics gr = Graphics.FromImage(img1);
-                img1.SetResolution(res, res);
-                System.Reflection.Assembly myAssembly;
-                myAssembly = System.Reflection.Assembly.GetExecutingAssembly();
-                // The resource name must match the embedded void.gif exactly. If it does not,
-                // stream is null and the Bitmap constructor throws, which the catch swallows.
-                Stream stream = myAssembly.GetManifestResourceStream("APBusiness.void.gif");
-                Bitmap im2 = new Bitmap(stream);
-
-                // Centering example: a 2550-wide check and a 1000-wide overlay give x = 775.
-                gr.DrawImage(im2, Convert.ToInt32(((float)(Check.Image.Width - im2.Width) / (float)2)), Convert.ToInt32(((float)(Check.Image.Height - im2.Height) / (float)2)));
+                using (Graphics gr = Graphics.FromImage(img1))
+                {
+                    img1.SetResolution(res, res);
+                    System.Reflection.Assembly myAssembly;
+                    myAssembly = System.Reflection.Assembly.GetExecutingAssembly();
+                    // The resource name must match the embedded void.gif exactly. If it does not,
+                    // stream is null and the Bitmap constructor throws; the catch then returns null.
+                    using (Stream stream = myAssembly.GetManifestResourceStream("APBusiness.void.gif"))
+                    using (Bitmap im2 = new Bitmap(stream))
+                    {
+                        // Centering example: a 2550-wide check and a 1000-wide overlay give x = 775.
+                        gr.DrawImage(im2, Convert.ToInt32(((float)(Check.Image.Width - im2.Width) / (float)2)), Convert.ToInt32(((float)(Check.Image.Height - im2.Height) / (float)2)));
+                    }
+                }
             }
             catch (Exception)
             {
+                if (img1 != null)
+                {
+                    img1.Dispose();
+                }
+                img1 = null;
             }
             return img1;
         }
