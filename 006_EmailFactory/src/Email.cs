@@ -274,13 +274,19 @@ namespace EmailFactory
                     BinaryFormatter bf = new BinaryFormatter();
                     bf.Binder = new CustomFormatBinder(); 
                     fs = new FileStream(SettingsFilePath, FileMode.Open);
-                    // The binder rejects any type outside the e-mail settings graph, and the cast
-                    // fails if the root is not an Email.
-                    Email e = (Email)bf.Deserialize(fs);
-                    // The stream is not closed if Deserialize throws, so the file handle lasts
-                    // until finalization.
-                    fs.Flush();
-                    fs.Close();
+                    Email e;
+                    try
+                    {
+                        // The binder rejects any type outside the e-mail settings graph, and the cast
+                        // fails if the root is not an Email.
+                        e = (Email)bf.Deserialize(fs);
+                        fs.Flush();
+                    }
+                    finally
+                    {
+                        // The stream is closed even if Deserialize throws.
+                        fs.Close();
+                    }
 
                     mSMTPServer = e.SMTPServer;
                     mPortNumber = e.PortNumber;
