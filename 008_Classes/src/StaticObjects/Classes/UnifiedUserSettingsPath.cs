@@ -95,7 +95,8 @@ namespace StaticObjects.Classes
                                 }
                                 mUserSetPath = true;
                                 MessageBox.Show("Caliber is unable to access a roaming profile. You will now be prompted to provide an alternate folder.", "Caliber", MessageBoxButtons.OK, MessageBoxIcon.Warning);
-                                FolderBrowserDialog folderBrowserDialog1 = new FolderBrowserDialog();
+                                using (FolderBrowserDialog folderBrowserDialog1 = new FolderBrowserDialog())
+                                {
 
                                 folderBrowserDialog1.Description = "Select a folder:";
                                 folderBrowserDialog1.SelectedPath = @"C:\";
@@ -112,6 +113,7 @@ namespace StaticObjects.Classes
                                 {
                                     sPath = folderBrowserDialog1.SelectedPath;
                                     mSelectedPath = folderBrowserDialog1.SelectedPath;
+                                }
                                 }
                             }
                                 // Subfolders are created only when the base folder already exists;
