@@ -182,6 +182,7 @@ namespace ThemeTools
 				// of rect.
 				using (LinearGradientBrush gBrush = new LinearGradientBrush(new System.Drawing.Point(rect.Left, rect.Top), new System.Drawing.Point(rect.Right, rect.Bottom), gGradientUpperLeftColor, lowerRightColor))
 				{
+					gph.FillRectangle(gBrush, rect);
 				}
 			}
 			catch (Exception ex)
