@@ -57,9 +57,9 @@ namespace Caliber.BankingIntegration.Clients
             }
             catch (System.Exception ex)
             {
-                // The message names Truist, and only ex.Message is kept; the inner exception and
-                // its stack trace are dropped.
-                throw new System.Exception($"Error getting balance from Truist. Try refreshing your token on Bank Management \nException: {ex.Message}");
+                // The message names Truist, and the original exception is kept as the inner
+                // exception.
+                throw new System.Exception($"Error getting balance from Truist. Try refreshing your token on Bank Management \nException: {ex.Message}", ex);
             }
         }
 
