@@ -1,4 +1,5 @@
 using System;
+using System.Globalization;
 using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
 
@@ -25,9 +26,9 @@ namespace Caliber.BankingIntegration.Converters
 
             if (token.Type == JTokenType.String)
             {
-                // A string token returns a formatted string, not a decimal, e.g. "12.5" gives
-                // "12.50". Parsing follows the current culture.
-                return decimal.Parse(token.ToString()).ToString("F2");
+                // A string token is parsed and returned as a decimal, e.g. "12.5" gives
+                // 12.5. Parsing follows the current culture.
+                return decimal.Parse(token.ToString());
             }
 
             // JSON null is accepted only for decimal?. For a plain decimal it falls through to the
@@ -43,7 +44,7 @@ namespace Caliber.BankingIntegration.Converters
         public override void WriteJson(JsonWriter writer, object value, JsonSerializer serializer)
         {
             // Writes the value as a string with two decimals, e.g. 3 becomes "3.00".
-            writer.WriteValue(string.Format("{0:F2}", value));
+            writer.WriteValue(string.Format(CultureInfo.InvariantCulture, "{0:F2}", value));
         }
     }
 }
