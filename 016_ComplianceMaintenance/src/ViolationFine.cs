@@ -76,8 +76,8 @@ namespace ComplianceMaintenance
             alParams.Add(oUtil.BuildParam(SqlDbType.Decimal, mAmount, "@Amount"));
             alParams.Add(oUtil.BuildParam(SqlDbType.Date, mFineDate, "@FineDate"));
             // Size becomes the length of the author text, e.g. 5 for "Smith", not 100; a null
-            // author throws here.
-            alParams.Add(oUtil.BuildParam(SqlDbType.VarChar, mAuthor, "@Author", ParameterDirection.Input, 100));
+            // author is sent as empty text.
+            alParams.Add(oUtil.BuildParam(SqlDbType.VarChar, mAuthor ?? string.Empty, "@Author", ParameterDirection.Input, 100));
             alParams.Add(oUtil.BuildParam(SqlDbType.Int, mARTransID, "@ARTransID"));
             alParams.Add(oUtil.BuildParam(SqlDbType.Int, userid, "@UserID"));
             // An output Int with pLen 0 gets Size 0, which fixed-size types ignore.
