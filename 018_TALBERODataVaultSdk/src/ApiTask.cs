@@ -260,12 +260,13 @@ namespace TALBERO.DataVault.Sdk
             apiTaskInfo.AuthSucceeded = true;
             apiTaskInfo.IsTokenValid = true;
 
-            // Unlike GetData, this branch does not set FileType.
+            // As in GetData, this branch sets FileType.
             if (!myHttpTaskInfo.Response.ContentType.Contains("xml"))
             {
                 apiTaskInfo.AuthSucceeded = true;
                 apiTaskInfo.Succeeded = myHttpTaskInfo.Response.StatusCode == HttpStatusCode.OK;
                 apiTaskInfo.File = myHttpTaskInfo.ResponseArray;
+                apiTaskInfo.FileType = myHttpTaskInfo.Response.ContentType;
 
                 return apiTaskInfo;
             }
