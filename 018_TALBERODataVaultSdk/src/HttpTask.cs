@@ -49,16 +49,16 @@ namespace TALBERO.DataVault.Sdk
         }
 
         /// <summary>
-        /// Synchronous GET. The query string is appended after a '?', but a query string that
-        /// already begins with '?' is dropped rather than appended.
+        /// Synchronous GET. The query string is appended after a '?', unless it already begins
+        /// with '?'.
         /// </summary>
         public HttpTaskInfo SendGetRequest(string uri, string queryString, SecureString accessToken, int timeoutMs)
         {
             var myHttpTaskInfo = new HttpTaskInfo();
 
-            if (queryString != null && !queryString.StartsWith("?"))
+            if (queryString != null)
             {
-                uri = uri + "?" + queryString;
+                uri = uri + (queryString.StartsWith("?") ? "" : "?") + queryString;
             }
 
             var request = (HttpWebRequest)WebRequest.Create(uri);
@@ -140,9 +140,8 @@ namespace TALBERO.DataVault.Sdk
                         }
                         myHttpTaskInfo.Response = response;
                         myHttpTaskInfo.ResponseArray = responseString;
-                        // Decodes with the machine's default ANSI code page rather than UTF-8, so
-                        // non-ASCII XML may decode differently on different machines.
-                        myHttpTaskInfo.ResponseString = Encoding.Default.GetString(responseString);
+                        // Decodes as UTF-8, so non-ASCII XML decodes the same on every machine.
+                        myHttpTaskInfo.ResponseString = Encoding.UTF8.GetString(responseString);
                     }
                     catch (Exception ex)
                     {
@@ -165,9 +164,9 @@ namespace TALBERO.DataVault.Sdk
         {
             var myHttpTaskInfo = new HttpTaskInfo();
 
-            if (queryString != null && !queryString.StartsWith("?"))
+            if (queryString != null)
             {
-                uri = uri + "?" + queryString;
+                uri = uri + (queryString.StartsWith("?") ? "" : "?") + queryString;
             }
 
             var request = (HttpWebRequest)WebRequest.Create(uri);
@@ -199,7 +198,7 @@ namespace TALBERO.DataVault.Sdk
 
             try
             {
-                var mytask = await request.GetResponseAsync();
+                var mytask = await WithTimeout(request.GetResponseAsync(), request, timeoutMs);
                 response = (HttpWebResponse)mytask;
             }
             catch (WebException wex)
@@ -242,7 +241,7 @@ namespace TALBERO.DataVault.Sdk
                         }
                         myHttpTaskInfo.Response = response;
                         myHttpTaskInfo.ResponseArray = responseString;
-                        myHttpTaskInfo.ResponseString = Encoding.Default.GetString(responseString);
+                        myHttpTaskInfo.ResponseString = Encoding.UTF8.GetString(responseString);
                     }
                     catch (Exception ex)
                     {
@@ -266,9 +265,9 @@ namespace TALBERO.DataVault.Sdk
         {
             var myHttpTaskInfo = new HttpTaskInfo();
 
-            if (queryString != null && !queryString.StartsWith("?"))
+            if (queryString != null)
             {
-                uri = uri + "?" + queryString;
+                uri = uri + (queryString.StartsWith("?") ? "" : "?") + queryString;
             }
 
             // Content-Length must match the UTF-8 byte count, not the character count; for
@@ -352,7 +351,7 @@ namespace TALBERO.DataVault.Sdk
                         }
                         myHttpTaskInfo.Response = response;
                         myHttpTaskInfo.ResponseArray = responseString;
-                        myHttpTaskInfo.ResponseString = Encoding.Default.GetString(responseString);
+                        myHttpTaskInfo.ResponseString = Encoding.UTF8.GetString(responseString);
                     }
                     catch (Exception ex)
                     {
@@ -375,9 +374,9 @@ namespace TALBERO.DataVault.Sdk
         {
             var myHttpTaskInfo = new HttpTaskInfo();
 
-            if (queryString != null && !queryString.StartsWith("?"))
+            if (queryString != null)
             {
-                uri = uri + "?" + queryString;
+                uri = uri + (queryString.StartsWith("?") ? "" : "?") + queryString;
             }
 
             var dataRequest = (postData != null) ? Encoding.UTF8.GetBytes(postData) : new byte[0];
@@ -411,11 +410,11 @@ namespace TALBERO.DataVault.Sdk
 
             try
             {
-                var postStream = await request.GetRequestStreamAsync();
+                var postStream = await WithTimeout(request.GetRequestStreamAsync(), request, timeoutMs);
                 postStream.Write(dataRequest, 0, dataRequest.Length);
                 postStream.Close();
 
-                var taskResponse = await request.GetResponseAsync();
+                var taskResponse = await WithTimeout(request.GetResponseAsync(), request, timeoutMs);
                 response = (HttpWebResponse)taskResponse;
             }
             catch (WebException wex)
@@ -459,7 +458,7 @@ namespace TALBERO.DataVault.Sdk
 
                         myHttpTaskInfo.Response = response;
                         myHttpTaskInfo.ResponseArray = responseString;
-                        myHttpTaskInfo.ResponseString = Encoding.Default.GetString(responseString);
+                        myHttpTaskInfo.ResponseString = Encoding.UTF8.GetString(responseString);
                     }
                     catch (Exception ex)
                     {
@@ -473,6 +472,18 @@ namespace TALBERO.DataVault.Sdk
             myHttpTaskInfo.Done();
 
             return myHttpTaskInfo;
+        }
+
+        /// <summary>
+        /// Aborts the request when the task has not finished within timeoutMs.
+        /// </summary>
+        private static async Task<T> WithTimeout<T>(Task<T> task, HttpWebRequest request, int timeoutMs)
+        {
+            if (await Task.WhenAny(task, Task.Delay(timeoutMs)) != task)
+            {
+                request.Abort();
+            }
+            return await task;
         }
 
     } // HttpTask
