@@ -385,10 +385,10 @@ namespace TALBERO.DataVault.Sdk
             param.Add("TransactionDesc", Utils.AsStringNull(newTransaction.TransactionDesc));
             param.Add("TransactionReference", Utils.AsStringNull(newTransaction.TransactionReference));
             param.Add("BatchReference", Utils.AsStringNull(newTransaction.BatchReference));
-            // The value read here is PaymentNumber, but it is sent under the key PayeeNumber.
+            // The value read here is PaymentNumber, and it is sent under the key PaymentNumber.
             // Whatever the server keys on depends on this key name, so keep it aligned with
             // TokenWithTemplateAsync.
-            param.Add("PayeeNumber", Utils.AsStringNull(newTransaction.PaymentNumber));
+            param.Add("PaymentNumber", Utils.AsStringNull(newTransaction.PaymentNumber));
             return PostItemResult<PayableToken>(apiAction, param.ListUrlEncoded());
         }
 
@@ -409,7 +409,7 @@ namespace TALBERO.DataVault.Sdk
             param.Add("BatchReference", Utils.AsStringNull(newTransaction.BatchReference));
             // This mirrors the key and property pairing in TokenWithTemplate. Change both together
             // or the two forms will send different fields.
-            param.Add("PayeeNumber", Utils.AsStringNull(newTransaction.PaymentNumber));
+            param.Add("PaymentNumber", Utils.AsStringNull(newTransaction.PaymentNumber));
             return await PostItemResultAsync<PayableToken>(apiAction, param.ListUrlEncoded());
         }
 
