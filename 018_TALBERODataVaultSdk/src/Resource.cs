@@ -320,6 +320,10 @@ namespace TALBERO.DataVault.Sdk
 				// Does nothing while a non-empty token is held. After the token is cleared below,
 				// the next attempt fetches a new one.
 				Authenticate<TResourceType>();
+				if (dataTaskInfo.Response != null)
+				{
+					dataTaskInfo.Response.Close();
+				}
 				switch (httpTaskType)
 				{
 					case HttpTaskType.GetRequest:
@@ -378,6 +382,10 @@ namespace TALBERO.DataVault.Sdk
                         result.Error = new Error { ErrorCode = 0, ErrorMessage = result.AuthResult.Message };
                         result.HasError = true;
                     }
+                }
+                if (dataTaskInfo.Response != null)
+                {
+                    dataTaskInfo.Response.Close();
                 }
                 return result;
 			}
@@ -447,6 +455,10 @@ namespace TALBERO.DataVault.Sdk
 						result.Error = new Error { ErrorCode = 0, ErrorMessage = result.AuthResult.Message };
 						result.HasError = true;
 					}
+				}
+				if (dataTaskInfo.Response != null)
+				{
+					dataTaskInfo.Response.Close();
 				}
 				return result;
 			}
