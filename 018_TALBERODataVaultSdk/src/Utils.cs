@@ -305,7 +305,7 @@ namespace TALBERO.DataVault.Sdk
                 }
 
                 if (!string.IsNullOrEmpty(buffer))
-                    buffer = buffer.Substring(0, buffer.Length - 1);
+                    buffer = buffer.Substring(0, buffer.Length - (delimeter ?? string.Empty).Length);
 
             }
             catch (Exception ex)
