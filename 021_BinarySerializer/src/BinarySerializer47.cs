@@ -25,8 +25,7 @@ namespace BinarySerializer
             int length = 4096;
             int bytesRead = 0;
             byte compressed = 0;
-            compressed = (byte)sslStream.ReadByte();
-            bytesRead = sslStream.Read(buffer, 0, 4);
+            compressed = ReadHeader(sslStream, buffer);
             length = CheckLength(BitConverter.ToInt32(buffer, 0));
             buffer = new byte[Math.Min(length, 4096)];
             int bytesToReadKB = length / 1024;
@@ -70,8 +69,7 @@ namespace BinarySerializer
             int length = 4096;
             int bytesRead = 0;
             byte compressed = 0;
-            compressed = (byte)sslStream.ReadByte();
-            bytesRead = sslStream.Read(buffer, 0, 4);
+            compressed = ReadHeader(sslStream, buffer);
             length = CheckLength(BitConverter.ToInt32(buffer, 0));
             buffer = new byte[Math.Min(length, 4096)];
             int bytesToReadKB = length / 1024;
@@ -245,6 +243,26 @@ namespace BinarySerializer
                 throw new InvalidDataException("Invalid message length.");
             }
             return length;
+        }
+
+        private static byte ReadHeader(SslStream sslStream, byte[] buffer)
+        {
+            int flag = sslStream.ReadByte();
+            if (flag < 0)
+            {
+                throw new EndOfStreamException();
+            }
+            int offset = 0;
+            while (offset < buffer.Length)
+            {
+                int n = sslStream.Read(buffer, offset, buffer.Length - offset);
+                if (n == 0)
+                {
+                    throw new EndOfStreamException();
+                }
+                offset += n;
+            }
+            return (byte)flag;
         }
         
     }
@@ -531,6 +549,13 @@ namespace BinarySerializer
 
             mRoleID = Convert.ToInt32(info.GetValue("RoleID", typeof(int)));
             mBinaryToken = Convert.ToString(info.GetValue("BinaryToken", typeof(string)));
+
+            foreach (System.Runtime.Serialization.SerializationEntry entry in info)
+            {
+                if (entry.Name == "AllCostCenters") { mAllCostCenters = Convert.ToBoolean(entry.Value); }
+                else if (entry.Name == "AssignedCostCenters") { mAssignedCostCenters = (List<int>)entry.Value; }
+                else if (entry.Name == "DivisionIDs") { mDivisionIDs = (System.Collections.ArrayList)entry.Value; }
+            }
         }
 
         // End Serialization
@@ -597,6 +622,9 @@ namespace BinarySerializer
             info.AddValue("RoleProperties", mAllowedRoleProperties, typeof(System.Collections.ArrayList));
             info.AddValue("RoleID", mRoleID, typeof(int));
             info.AddValue("BinaryToken", mBinaryToken, typeof(string));
+            info.AddValue("AllCostCenters", mAllCostCenters, typeof(bool));
+            info.AddValue("AssignedCostCenters", mAssignedCostCenters, typeof(List<int>));
+            info.AddValue("DivisionIDs", mDivisionIDs, typeof(System.Collections.ArrayList));
         }
 
         public string WSUsrJson()
@@ -828,7 +856,7 @@ namespace BinarySerializer
         // Double Quotes NUll function- ONLY USE IF values are being used in CSV FILES!
         public static string dblQNull(string input)
         {
-            return @"""" + sNull(input, 0, true) + @"""";
+            return @"""" + sNull(input, 0, true).Replace(@"""", @"""""") + @"""";
         }
 
         /// <summary>
@@ -836,9 +864,9 @@ namespace BinarySerializer
         /// </summary>
         public static string dblQNullCond(string input)
         {
-            if (input.Contains(",") | input.Contains("'"))
+            if (sNull(input, 0, true).IndexOfAny(new[] { ',', '\'', '"', '\r', '\n' }) >= 0)
             {
-                return @"""" + sNull(input, 0, true) + @"""";
+                return @"""" + sNull(input, 0, true).Replace(@"""", @"""""") + @"""";
             }
             else
             {
@@ -1458,7 +1486,7 @@ namespace BinarySerializer
                         oNull = "''";
                     }
                 }
-                else if (string.IsNullOrEmpty(value.ToString()) & AllowNull == true)
+                else if ((value == null || string.IsNullOrEmpty(value.ToString())) & AllowNull == true)
                 {
                     oNull = "NULL";
                 }
