@@ -131,9 +131,11 @@ namespace BinarySerializer.Encryption
         {
             try
             {
-                RNGCryptoServiceProvider csprng = new RNGCryptoServiceProvider();
                 byte[] salt = new byte[SALT_BYTE_SIZE];
-                csprng.GetBytes(salt);
+                using (RNGCryptoServiceProvider csprng = new RNGCryptoServiceProvider())
+                {
+                    csprng.GetBytes(salt);
+                }
 
                 byte[] hash = PBKDF2(password, salt, PBKDF2_ITERATIONS, HASH_BYTE_SIZE);
                 
@@ -179,9 +181,11 @@ namespace BinarySerializer.Encryption
 
         private static byte[] PBKDF2(string password, byte[] salt, int iterations, int outputBytes)
         {
-            Rfc2898DeriveBytes pbkdf2 = new Rfc2898DeriveBytes(password, salt);
-            pbkdf2.IterationCount = iterations;
-            return pbkdf2.GetBytes(outputBytes);
+            using (Rfc2898DeriveBytes pbkdf2 = new Rfc2898DeriveBytes(password, salt))
+            {
+                pbkdf2.IterationCount = iterations;
+                return pbkdf2.GetBytes(outputBytes);
+            }
         }
 
         private static bool SlowEquals(byte[] a, byte[] b)
