@@ -30,13 +30,14 @@ namespace BinarySerializer
             writer.WriteStartObject();
             if (value is DataTable dt)
             {
-                NormalizeDateTimeKinds(dt);
+                var copy = dt.Clone();
+                FillWithUnspecifiedDateTimeMode(dt, copy);
                 writer.WritePropertyName("__type");
                 writer.WriteValue("DataTable");
                 writer.WritePropertyName("xml");
                 using (var sw = new StringWriter())
                 {
-                    dt.WriteXml(sw, XmlWriteMode.WriteSchema);
+                    copy.WriteXml(sw, XmlWriteMode.WriteSchema);
                     writer.WriteValue(sw.ToString());
                 }
             }
@@ -47,12 +48,14 @@ namespace BinarySerializer
                 writer.WritePropertyName("xml");
                 using (var sw = new StringWriter())
                 {
+                    var copy = ds.Clone();
+                    copy.EnforceConstraints = false;
                     foreach (DataTable t in ds.Tables)
                     {
-                        NormalizeDateTimeKinds(t);
+                        FillWithUnspecifiedDateTimeMode(t, copy.Tables[t.TableName, t.Namespace]);
                     }
 
-                    ds.WriteXml(sw, XmlWriteMode.WriteSchema);
+                    copy.WriteXml(sw, XmlWriteMode.WriteSchema);
                     writer.WriteValue(sw.ToString());
                 }
             }
@@ -95,6 +98,26 @@ namespace BinarySerializer
                 return ds;
             }
             return null;
+        }
+
+        private static void FillWithUnspecifiedDateTimeMode(DataTable source, DataTable copy)
+        {
+            foreach (DataColumn column in copy.Columns)
+            {
+                if (column.DataType == typeof(DateTime))
+                {
+                    column.DateTimeMode = DataSetDateTime.Unspecified;
+                }
+            }
+
+            copy.BeginLoadData();
+            foreach (DataRow row in source.Rows)
+            {
+                copy.ImportRow(row);
+            }
+
+            copy.EndLoadData();
+            NormalizeDateTimeKinds(copy);
         }
 
         private static void NormalizeDateTimeKinds(DataTable dt)
