@@ -195,7 +195,7 @@ namespace BinarySerializer
             if (type == typeof(TimeSpan))
                 return new TimeSpan(reader.ReadInt64());
 
-            if (type == typeof(Type))
+            if (type != null && typeof(Type).IsAssignableFrom(type))
             {
                 int valueLength = reader.ReadInt32();
                 byte[] valueBytes = reader.ReadBytes(valueLength);
