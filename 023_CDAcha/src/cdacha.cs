@@ -34,25 +34,17 @@ namespace CDAcha
         }
 
         /// <summary>
-        /// Resets the grouped items and fills them from the transfer list. Errors are shown in a
-        /// message box rather than returned, and the return value is always null; callers rely on
-        /// mARTO instead.
+        /// Resets the grouped items and fills them from the transfer list. Errors reach the caller,
+        /// and the return value is always null; callers rely on mARTO instead.
         /// </summary>
         private System.Collections.ArrayList RebuildTransferObjects(System.Collections.ArrayList art)
         {
             System.Collections.ArrayList toret = null;
 
-            try
+            mARTO = new List<CDACHAItem>();
+            foreach (ParentTransferObject tobj in art)
             {
-                mARTO = new List<CDACHAItem>();
-                foreach (ParentTransferObject tobj in art)
-                {
-                    GetCDAchaItem(tobj);
-                }
-            }
-            catch (Exception ex)
-            {
-                Microsoft.VisualBasic.Interaction.MsgBox(ex.Message, MsgBoxStyle.Information, "Error");
+                GetCDAchaItem(tobj);
             }
 
             return toret;
@@ -239,13 +231,13 @@ namespace CDAcha
                     achgen.ACHRecord1 = rec1;
 
                     rec5 = null;
-                    hasach = true;
                     foreach(CDACHAItem citem in mARTO)
                     {
                         // Zero-total groups get no entry line and do not advance the sequence
                         // number, so sequence numbers stay contiguous across written entries.
                         if (citem.Total != 0)
                         {
+                            hasach = true;
                             //make this the top node for the transfer
                             if (rec5 == null)
                             {
@@ -352,9 +344,8 @@ namespace CDAcha
                         }
                     }
 
-                    // hasach is set true before the loop and never cleared, so this branch is not
-                    // reached as the code stands; a file is generated even when every total is
-                    // zero.
+                    // hasach is set true only when some item has a non-zero total, so no file is
+                    // generated when every total is zero.
                     if (hasach == false)
                     {
                         ermsg = "There is no ACH data for this client, the resulting file would contain no meaningful information.\r\nThis operation will be aborted.";
