@@ -89,7 +89,7 @@ namespace IntegrationUtils.DataVault
                 nhaf.HOAStateOfOrganization = ars.HOAStateOfOrg;
                 nhaf.AlternateMailingAddress = ars.HOAAlternateMailingAddress;
                 nhaf.HOALockboxIDNumber = ars.HOALockboxIDNumber;
-                nhaf.LockboxLiveDate = ars.HOALockboxLiveDate.ToString("yyyyddMM");
+                nhaf.LockboxLiveDate = ars.HOALockboxLiveDate.ToString("yyyyMMdd");
                 nhaf.NumberOfDoorsUnits = ars.HOANumberOfDoors;
                 // Currency formatting is stripped, e.g. "$1,250.00" becomes "1250.00".
                 nhaf.AverageAmountAssessed = ars.HOAAverageAmountAssessed.Replace("$", "").Replace(",", "");
