@@ -228,7 +228,7 @@ namespace xNull {
                                     // Convert.ToInt32 rounds, so a numeric string such as 0.4
                                     // becomes 0 and gives false while 0.6 gives true; values
                                     // beyond the Int32 range throw and fall to false.
-                                    if (Math.Abs(Convert.ToInt32(value)) != 0) return true;
+                                    if (Math.Abs(Convert.ToInt32(Convert.ToDouble(value))) != 0) return true;
                                     else return false;
                         } catch (Exception exx) {
                             return false;
