@@ -13,6 +13,7 @@ namespace PayLeaseAPI.Classes
         /// Shared static list; it stays empty until the first GetErrorCode call fills it.
         /// </summary>
         static private List<ErrorCode> AllErrorCodes = new List<ErrorCode>();
+        static private readonly object LoadLock = new object();
 
         /// <summary>
         /// Returns the entry whose Code matches, or null when the number is not in the table, so
@@ -20,11 +21,14 @@ namespace PayLeaseAPI.Classes
         /// </summary>
         static public ErrorCode GetErrorCode(int code)
         {
-            // An empty list is the only sign that loading has not happened yet; there is no lock,
-            // so two threads arriving together can both run LoadCodes.
-            if (AllErrorCodes.Count == 0)
+            // An empty list is the only sign that loading has not happened yet; the lock lets only
+            // one thread run LoadCodes while others arriving together wait for it to finish.
+            lock (LoadLock)
             {
-                LoadCodes();
+                if (AllErrorCodes.Count == 0)
+                {
+                    LoadCodes();
+                }
             }
 
             // Linear scan in insertion order; with unique codes the first match is the only match.
