@@ -3,6 +3,7 @@ using System;
 using System.Collections.Generic;
 using System.Data;
 using System.Linq;
+using System.Security;
 
 namespace PayLeaseAPI.Classes
 {
@@ -27,8 +28,8 @@ namespace PayLeaseAPI.Classes
         public List<object> Residents { get; set; }
 
         /// <summary>
-        /// Template whose bracketed tokens are swapped for values by ToString; values are inserted
-        /// as is, with no XML escaping.
+        /// Template whose bracketed tokens are swapped for values by ToString; values are XML
+        /// escaped before insertion.
         /// </summary>
         private string _xml = "<Property>" +
                                 "<PropertyID>[PROPERTYID]</PropertyID>" +
@@ -47,14 +48,13 @@ namespace PayLeaseAPI.Classes
                               "</Property>";
 
         /// <summary>
-        /// Writes the result back into _xml, so the tokens are gone after the first call and later
-        /// calls return the first output even if properties change.
+        /// Renders into a fresh copy of _xml, so every call reflects the current property values.
         /// </summary>
         public override string ToString()
         {
             // A null string property makes String.Replace throw, so every string field must be
             // set, at least to empty, before rendering.
-            this._xml = this._xml.Replace("[PROPERTYID]", PropertyID).Replace("[PROPERTYNAME]", PropertyName).Replace("[STREETADDRESS]", StreetAddress).Replace("[CITY]", City).Replace("[STATE]", State).Replace("[POSTALCODE]", PostalCode).Replace("[PHONE]", Phone).Replace("[FAX]", Fax).Replace("[EMAIL]", Email).Replace("[UNITCOUNT]", UnitCount.ToString()).Replace("[FREQID]", FreqID.ToString()).Replace("[LOGOURL]", LogoUrl);
+            string xml = this._xml.Replace("[PROPERTYID]", SecurityElement.Escape(PropertyID)).Replace("[PROPERTYNAME]", SecurityElement.Escape(PropertyName)).Replace("[STREETADDRESS]", SecurityElement.Escape(StreetAddress)).Replace("[CITY]", SecurityElement.Escape(City)).Replace("[STATE]", SecurityElement.Escape(State)).Replace("[POSTALCODE]", SecurityElement.Escape(PostalCode)).Replace("[PHONE]", SecurityElement.Escape(Phone)).Replace("[FAX]", SecurityElement.Escape(Fax)).Replace("[EMAIL]", SecurityElement.Escape(Email)).Replace("[UNITCOUNT]", UnitCount.ToString()).Replace("[FREQID]", FreqID.ToString()).Replace("[LOGOURL]", SecurityElement.Escape(LogoUrl));
             string paymentfieldxml = "<PaymentField>" +
                                     "<FieldName>[FIELDNAME]</FieldName>" +
                                     "<VarName>[VARNAME]</VarName>" +
@@ -72,12 +72,12 @@ namespace PayLeaseAPI.Classes
                 // Fresh copy of the template per field so earlier substitutions do not leak into
                 // the next one.
                 string _pfx = paymentfieldxml;
-                _pfx = _pfx.Replace("[FIELDNAME]", pf.FieldName).Replace("[VARNAME]", pf.VarName).Replace("[BANKNAME]", pf.BankName).Replace("[BANKACCOUNTTYPE]", pf.BankAccountType).Replace("[BANKACCOUNTROUTING]", pf.BankAccountRouting).Replace("[BANKACCOUNTNUMBER]", pf.BankAccountNumber);
+                _pfx = _pfx.Replace("[FIELDNAME]", SecurityElement.Escape(pf.FieldName)).Replace("[VARNAME]", SecurityElement.Escape(pf.VarName)).Replace("[BANKNAME]", SecurityElement.Escape(pf.BankName)).Replace("[BANKACCOUNTTYPE]", SecurityElement.Escape(pf.BankAccountType)).Replace("[BANKACCOUNTROUTING]", SecurityElement.Escape(pf.BankAccountRouting)).Replace("[BANKACCOUNTNUMBER]", SecurityElement.Escape(pf.BankAccountNumber));
                 paymentfields = paymentfields + _pfx;
             }
             // With no payment fields this leaves an empty PaymentFields element.
-            this._xml = this._xml.Replace("[PAYMENTFIELDS]", paymentfields);
-            return this._xml;
+            xml = xml.Replace("[PAYMENTFIELDS]", paymentfields);
+            return xml;
         }
 
         public Property()
@@ -100,11 +100,11 @@ namespace PayLeaseAPI.Classes
             {
                 StreetAddress = xNull.sNull(dr["StreetAddress"]);
             }
-            // An Address column overwrites PropertyName, not StreetAddress, and wins over
-            // PropertyName because it is read afterwards.
+            // An Address column fills StreetAddress and wins over a StreetAddress column
+            // because it is read afterwards.
             if (dr.Table.Columns.Contains("Address"))
             {
-                PropertyName = xNull.sNull(dr["Address"]);
+                StreetAddress = xNull.sNull(dr["Address"]);
             }
             City = xNull.sNull(dr["City"]);
             State = xNull.sNull(dr["State"]);
