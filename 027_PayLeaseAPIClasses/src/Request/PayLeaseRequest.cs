@@ -1,4 +1,5 @@
 using System;
+using System.Security;
 
 namespace PayLeaseAPI.Classes.Request
 {
@@ -27,10 +28,10 @@ namespace PayLeaseAPI.Classes.Request
             // Replacements run in this order, so a credential, mode or type value containing a
             // later placeholder such as "[ACTIONDATA]" is itself replaced. A null value removes
             // its placeholder.
-            _xml = _xml.Replace("[USERID]", _credentials.UserID)
-                .Replace("[USERNAME]", _credentials.Username)
-                .Replace("[PASSWORD]", _credentials.Password)
-                .Replace("[APIKEY]", _credentials.ApiKey)
+            _xml = _xml.Replace("[USERID]", SecurityElement.Escape(_credentials.UserID))
+                .Replace("[USERNAME]", SecurityElement.Escape(_credentials.Username))
+                .Replace("[PASSWORD]", SecurityElement.Escape(_credentials.Password))
+                .Replace("[APIKEY]", SecurityElement.Escape(_credentials.ApiKey))
                 .Replace("[MODE]", _mode)
                 .Replace("[ACTIONTYPE]", _actionType)
                 .Replace("[ACTIONDATA]", _actionData)
