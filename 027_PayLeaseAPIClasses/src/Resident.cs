@@ -3,7 +3,9 @@ using PayLeaseAPI.Classes.Response;
 using System;
 using System.Collections.Generic;
 using System.Data;
+using System.Globalization;
 using System.Linq;
+using System.Security;
 
 namespace PayLeaseAPI.Classes
 {
@@ -31,7 +33,7 @@ namespace PayLeaseAPI.Classes
         public List<BankAccount> BankAccounts { get; set; }
 
         /// <summary>
-        /// Template filled by ToString; values are not XML-escaped.
+        /// Template filled by ToString; string values are XML-escaped.
         /// </summary>
         private string _xml = "<Resident>" +
                                 "<ResidentID>[RESIDENTID]</ResidentID>" +
@@ -56,10 +58,10 @@ namespace PayLeaseAPI.Classes
         /// </summary>
         public override string ToString()
         {
-            return _xml.Replace("[RESIDENTID]", ResidentID).Replace("[PROPERTYID]", PropertyID).Replace("[FIRSTNAME]", FirstName)
-                .Replace("[LASTNAME]", LastName).Replace("[STREETADDRESS]", StreetAddress).Replace("[CITY]", City).Replace("[STATE]", State)
-                .Replace("[POSTALCODE]", PostalCode).Replace("[PHONE]", Phone).Replace("[AMOUNT]", Amount.ToString()).Replace("[HOLD]", Hold ? "TRUE" : "FALSE")
-                .Replace("[UNIT]", Unit).Replace("[SECONDARYRESIDENTID]", SecondaryResidentID).Replace("[GENERATEREGISTRATIONURL]", GenerateRegistrationUrl ? "TRUE" : "FALSE");
+            return _xml.Replace("[RESIDENTID]", SecurityElement.Escape(ResidentID)).Replace("[PROPERTYID]", SecurityElement.Escape(PropertyID)).Replace("[FIRSTNAME]", SecurityElement.Escape(FirstName))
+                .Replace("[LASTNAME]", SecurityElement.Escape(LastName)).Replace("[STREETADDRESS]", SecurityElement.Escape(StreetAddress)).Replace("[CITY]", SecurityElement.Escape(City)).Replace("[STATE]", SecurityElement.Escape(State))
+                .Replace("[POSTALCODE]", SecurityElement.Escape(PostalCode)).Replace("[PHONE]", SecurityElement.Escape(Phone)).Replace("[AMOUNT]", Amount.ToString(CultureInfo.InvariantCulture)).Replace("[HOLD]", Hold ? "TRUE" : "FALSE")
+                .Replace("[UNIT]", SecurityElement.Escape(Unit)).Replace("[SECONDARYRESIDENTID]", SecurityElement.Escape(SecondaryResidentID)).Replace("[GENERATEREGISTRATIONURL]", GenerateRegistrationUrl ? "TRUE" : "FALSE");
         }
 
         /// <summary>
