@@ -179,7 +179,7 @@ namespace Caliber.Exceptions
         /// </summary>
         public bool Equals(ValidationErrorCode value)
         {
-            return (value._numericValue == _numericValue);
+            return (value != null && value._numericValue == _numericValue);
         }
 
         /// <summary>
