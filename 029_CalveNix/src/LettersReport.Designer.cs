@@ -29,6 +29,7 @@ namespace CalveNix {
             Series series4 = new Series();
             StackedBarSeriesView stackedBarSeriesView4 = new StackedBarSeriesView();
             Series series5 = new Series();
+            StackedBarSeriesView stackedBarSeriesView5 = new StackedBarSeriesView();
             this.topMarginBand1 = new TopMarginBand();
             this.bottomMarginBand1 = new BottomMarginBand();
             this.reportHeaderBand1 = new ReportHeaderBand();
@@ -57,6 +58,7 @@ namespace CalveNix {
             ((ISupportInitialize)(series4)).BeginInit();
             ((ISupportInitialize)(stackedBarSeriesView4)).BeginInit();
             ((ISupportInitialize)(series5)).BeginInit();
+            ((ISupportInitialize)(stackedBarSeriesView5)).BeginInit();
             ((ISupportInitialize)(this.objectDataSource1)).BeginInit();
             ((ISupportInitialize)(this)).BeginInit();
             // 
@@ -136,6 +138,7 @@ namespace CalveNix {
             series5.ArgumentDataMember = "ClientName";
             series5.Name = "Compliance";
             series5.ValueDataMembersSerializable = "ViolationLetterCount";
+            series5.View = stackedBarSeriesView5;
             this.xrChart1.SeriesSerializable = new Series[] {
             series1,
             series2,
@@ -269,6 +272,7 @@ namespace CalveNix {
             ((ISupportInitialize)(series3)).EndInit();
             ((ISupportInitialize)(stackedBarSeriesView4)).EndInit();
             ((ISupportInitialize)(series4)).EndInit();
+            ((ISupportInitialize)(stackedBarSeriesView5)).EndInit();
             ((ISupportInitialize)(series5)).EndInit();
             ((ISupportInitialize)(this.xrChart1)).EndInit();
             ((ISupportInitialize)(this.objectDataSource1)).EndInit();
