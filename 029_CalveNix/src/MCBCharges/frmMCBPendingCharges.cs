@@ -60,7 +60,7 @@ namespace CalveNix.MCBCharges
         /// </summary>
         private void LoadDates()
         {
-            deDateInitRange.Properties.MaxValue = DateTime.Now.AddHours(23).AddMinutes(59).AddSeconds(59);
+            deDateInitRange.Properties.MaxValue = DateTime.Today.AddHours(23).AddMinutes(59).AddSeconds(59);
             deDateEndRange.Properties.MaxValue = DateTime.Today.AddHours(23).AddMinutes(59).AddSeconds(59);
             // By default the range covers the last 45 days up to now.
             deDateInitRange.DateTime = DateTime.Now.AddDays(-45);
@@ -235,7 +235,7 @@ namespace CalveNix.MCBCharges
 
             var dateInit = (deDateInitRange.EditValue != null)
                 ? Convert.ToDateTime(deDateInitRange.EditValue)
-                : DateTime.Now.AddMonths(-45);
+                : DateTime.Now.AddDays(-45);
             var dateEnd = (deDateEndRange.EditValue != null)
                 ? Convert.ToDateTime(deDateEndRange.EditValue)
                 : DateTime.Now;
@@ -261,6 +261,12 @@ namespace CalveNix.MCBCharges
 
             // Clear the columns so the grid regenerates them from the new table's schema on each
             // load.
+            var oldCheckBox = gvItems.Columns["selected"]?.ColumnEdit;
+            if (oldCheckBox != null)
+            {
+                dgItems.RepositoryItems.Remove(oldCheckBox);
+                oldCheckBox.Dispose();
+            }
             gvItems.Columns.Clear();
             dgItems.DataSource = AddCustomColumn(ds1.Tables["Charges"]);
 
@@ -300,6 +306,7 @@ namespace CalveNix.MCBCharges
                 }
             }
 
+            gvItems.CustomRowCellEdit -= GvItems_CustomRowCellEdit;
             gvItems.CustomRowCellEdit += GvItems_CustomRowCellEdit;
             gvItems.BestFitColumns();
             SetActionButtonsAvailability();
@@ -537,6 +544,7 @@ namespace CalveNix.MCBCharges
                 {
                     LoadCharges();
                 }
+                frmEditCharge.Dispose();
             }
         }
         
@@ -627,6 +635,7 @@ namespace CalveNix.MCBCharges
                 {
                     UpdateSelectedChargeStatus((int)Enums.MCBChargeStatus.Cancelled, frmCancelReason.CancellationReason);
                 }
+                frmCancelReason.Dispose();
             }
         }
 
