@@ -6,6 +6,7 @@ using System.Security.Cryptography;
 
 namespace APUtilities.Models
 {
+    [Serializable]
     public class DisplayObj : ICloneable
     {
         #region Public Properties
