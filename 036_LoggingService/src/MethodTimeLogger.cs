@@ -230,7 +230,11 @@ namespace LoggingService
                 {
                     // Before the emit decision: a child that is dropped still happened, and losing it
                     // would distort the parent's rollup.
-                    QosAccounting.AccumulateChild(operation.Parent.Counters, operation.Counters, functionalArea, milliseconds, DbCallDisplayName(method, operation));
+                    string dbCallName = DbCallDisplayName(method, operation);
+                    lock (operation.Parent.Counters)
+                    {
+                        QosAccounting.AccumulateChild(operation.Parent.Counters, operation.Counters, functionalArea, milliseconds, dbCallName);
+                    }
                 }
 
                 // An unmatched pop can still count as KPI by area alone, and it is treated as
@@ -273,7 +277,10 @@ namespace LoggingService
                 {
                     // Into the PARENT's overhead, not this operation's: this operation's event has
                     // already been written.
-                    operation.Parent.Counters.OverheadTicks += logTicks;
+                    lock (operation.Parent.Counters)
+                    {
+                        operation.Parent.Counters.OverheadTicks += logTicks;
+                    }
                 }
             }
         }
