@@ -108,12 +108,13 @@ namespace APCheckPrinting
 
             try
             {
-                frmPayment.LoadSilent(sManualCheckNumber, oOldInvoice.ManualPaymentDate, ref sErrorMessage);
+                if (!frmPayment.LoadSilent(sManualCheckNumber, oOldInvoice.ManualPaymentDate, ref sErrorMessage) || sErrorMessage != "")
+                    throw new Exception(sErrorMessage);
                 frmPayment.PrintPaymentSilent(sManualCheckNumber, paymentType, ref sErrorMessage, bOverrideValidation);
 
-                // LoadSilent and PrintPaymentSilent report failures only through sErrorMessage, so
-                // a non-empty message after both calls is turned into an exception here and then
-                // wrapped by the general catch below.
+                // A failed load or a non-empty message after either call is turned into an
+                // exception here and then wrapped by the general catch below, so nothing is
+                // printed from a form that did not load.
                 if (sErrorMessage != "")
                     throw new Exception(sErrorMessage);
             }
@@ -288,12 +289,14 @@ namespace APCheckPrinting
                 _ConnectionString, _WSURL, _ConnType, _UserID);
 
             // The client is loaded only for a positive id. Any error text from LoadFull is
-            // discarded.
+            // thrown as an exception.
             if (iClientID > 0)
             {
                 client.ClientID = iClientID;
                 string sErrorMessage = "";
                 client.LoadFull(ref sErrorMessage);
+                if (sErrorMessage != "")
+                    throw new Exception(sErrorMessage);
             }
 
             return client;
@@ -392,7 +395,7 @@ namespace APCheckPrinting
         /// <summary>
         /// Voiding a refund reverses every AR transaction returned by LoadRefundARTransaction for
         /// the invoice and then clears the payment applications on each one, both dated dtVoidDate.
-        /// Errors are logged rather than thrown, so the caller is not told when this fails.
+        /// Errors are logged and then rethrown, so the caller is told when this fails.
         /// </summary>
         private void ReverseRefundARTransactionAndPaymentApplication(int iInvoiceID, DateTime dtVoidDate)
         {
@@ -456,6 +459,7 @@ namespace APCheckPrinting
             catch (Exception ex)
             {
                 ReportError(@"Error APCP-01", @"ReverseRefundARTransactionAndPaymentApplication", ex);
+                throw;
             }
         }
 
