@@ -44,6 +44,10 @@ namespace EmailFormsLibrary.Classes
                 // gets false with whatever message it passed in.
                 return false;
             }
+            finally
+            {
+                frm.Dispose();
+            }
         }
 
         /// <summary>
@@ -82,8 +86,10 @@ namespace EmailFormsLibrary.Classes
                 // ContentLength must be set before GetRequestStream opens the stream, and must
                 // equal the bytes written.
                 request.ContentLength = bodyBytes.Length;
-                var reqStream = request.GetRequestStream();
-                reqStream.Write(bodyBytes, 0, bodyBytes.Length);
+                using (var reqStream = request.GetRequestStream())
+                {
+                    reqStream.Write(bodyBytes, 0, bodyBytes.Length);
+                }
 
                 System.Net.HttpWebResponse response;
                 try
@@ -94,28 +100,34 @@ namespace EmailFormsLibrary.Classes
                 {
                     // A non-success HTTP status surfaces as a WebException here, so its status
                     // text becomes the message returned to the user.
-                    eMsg = ((System.Net.HttpWebResponse) webEx.Response).StatusDescription;
+                    eMsg = (webEx.Response as System.Net.HttpWebResponse)?.StatusDescription ?? webEx.Message;
+                    webEx.Response?.Close();
                     return false;
                 }
 
-                if (response.StatusCode == System.Net.HttpStatusCode.OK)
+                using (response)
                 {
-                    using (System.IO.StreamReader streamReader = new System.IO.StreamReader(response.GetResponseStream()))
+                    if (response.StatusCode == System.Net.HttpStatusCode.OK)
                     {
-                        string res = streamReader.ReadToEnd();
+                        using (System.IO.StreamReader streamReader = new System.IO.StreamReader(response.GetResponseStream()))
+                        {
+                            string res = streamReader.ReadToEnd();
 
-                        // A 200 with a blank body falls through to return false with eMsg left
-                        // empty.
-                        if (string.IsNullOrWhiteSpace(res))
-                        {
-                            Console.Out.WriteLine($"Response contained empty body...");
-                        }
-                        else
-                        {
-                            events = JsonConvert.DeserializeObject<List<SendGridEvent>>(res);
-                            return true;
+                            // A 200 with a blank body falls through to return false with eMsg left
+                            // empty.
+                            if (string.IsNullOrWhiteSpace(res))
+                            {
+                                Console.Out.WriteLine($"Response contained empty body...");
+                            }
+                            else
+                            {
+                                events = JsonConvert.DeserializeObject<List<SendGridEvent>>(res);
+                                return true;
+                            }
                         }
                     }
+                    else
+                        eMsg = response.StatusDescription;
                 }
             }
             catch (Exception ex)
