@@ -22,8 +22,9 @@ namespace EmailFormsLibrary.Controls
             this.btnMenu = new DevExpress.XtraEditors.SimpleButton();
             this.lblFilename = new DevExpress.XtraEditors.LabelControl();
             this.lblSize = new DevExpress.XtraEditors.LabelControl();
-            this.imageList1 = new System.Windows.Forms.ImageList();
-            this.barManager1 = new DevExpress.XtraBars.BarManager();
+            this.components = new System.ComponentModel.Container();
+            this.imageList1 = new System.Windows.Forms.ImageList(this.components);
+            this.barManager1 = new DevExpress.XtraBars.BarManager(this.components);
             this.barDockControlTop = new DevExpress.XtraBars.BarDockControl();
             this.barDockControlBottom = new DevExpress.XtraBars.BarDockControl();
             this.barDockControlLeft = new DevExpress.XtraBars.BarDockControl();
@@ -31,9 +32,9 @@ namespace EmailFormsLibrary.Controls
             this.barOpenAttachment = new DevExpress.XtraBars.BarButtonItem();
             this.barRemoveAttachment = new DevExpress.XtraBars.BarButtonItem();
             this.barRename = new DevExpress.XtraBars.BarButtonItem();
-            this.cmnuAttachment = new DevExpress.XtraBars.PopupMenu();
-            this.fileImageList = new DevExpress.Utils.ImageCollection();
-            this.dpiAwareImageCollection1 = new DevExpress.Utils.DPIAwareImageCollection();
+            this.cmnuAttachment = new DevExpress.XtraBars.PopupMenu(this.components);
+            this.fileImageList = new DevExpress.Utils.ImageCollection(this.components);
+            this.dpiAwareImageCollection1 = new DevExpress.Utils.DPIAwareImageCollection(this.components);
             ((System.ComponentModel.ISupportInitialize)(this.imgMain.Properties)).BeginInit();
             ((System.ComponentModel.ISupportInitialize)(this.barManager1)).BeginInit();
             ((System.ComponentModel.ISupportInitialize)(this.cmnuAttachment)).BeginInit();
