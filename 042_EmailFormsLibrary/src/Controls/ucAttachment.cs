@@ -108,9 +108,9 @@ namespace EmailFormsLibrary.Controls
                 if (supportedExtensions.Contains(info.Extension.ToLower()))
                 {
                     imgMain.Properties.SizeMode = PictureSizeMode.Stretch;
-                    // Image.FromFile keeps the file open while the image exists, so the attachment
-                    // stays locked on disk.
-                    imgMain.Image = Image.FromFile(file);
+                    // The image is decoded from the bytes already read, so the attachment is not
+                    // kept open on disk.
+                    imgMain.Image = Image.FromStream(new MemoryStream(bytes));
                     return;
                 }
                 else
