@@ -71,6 +71,7 @@ namespace EmailFormsLibrary.Forms
         private void btnPropagate_Click(object sender, EventArgs e)
         {
             string eMsg = "";
+            string errors = "";
 
             if (chkLocal.Checked)
             {
@@ -78,7 +79,8 @@ namespace EmailFormsLibrary.Forms
                 {
                     if (clstLocal.Items[i].CheckState == CheckState.Checked)
                     {
-                        PropagateThis(false, (int)(EmailSettingTypes)((DevExpress.XtraEditors.Controls.ListBoxItem)clstLocal.Items[i]).Value, ref eMsg);
+                        if (!PropagateThis(false, (int)(EmailSettingTypes)((DevExpress.XtraEditors.Controls.ListBoxItem)clstLocal.Items[i]).Value, ref eMsg))
+                            errors += eMsg + Environment.NewLine;
                     }
                 }
             }
@@ -89,12 +91,18 @@ namespace EmailFormsLibrary.Forms
                 {
                     if (clstGlobal.Items[i].CheckState == CheckState.Checked)
                     {
-                        PropagateThis(true, (int)(EmailSettingTypes)((DevExpress.XtraEditors.Controls.ListBoxItem)clstGlobal.Items[i]).Value, ref eMsg);
+                        if (!PropagateThis(true, (int)(EmailSettingTypes)((DevExpress.XtraEditors.Controls.ListBoxItem)clstGlobal.Items[i]).Value, ref eMsg))
+                            errors += eMsg + Environment.NewLine;
                     }
                 }
             }
-            // The dialog returns OK even when a copy fails. The error text gathered in eMsg and
-            // each call's result are not looked at here.
+            // When a copy fails, the gathered error text is shown and the dialog stays open.
+            if (errors.Length > 0)
+            {
+                XtraMessageBox.Show(errors, "Propagate", MessageBoxButtons.OK, MessageBoxIcon.Error);
+                DialogResult = DialogResult.None;
+                return;
+            }
             DialogResult = DialogResult.OK;
         }
 
