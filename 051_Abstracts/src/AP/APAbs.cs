@@ -117,7 +117,8 @@ namespace Abstracts.AP
                     }
                 }
 
-                // ManuallyDisabled is not compared here, although GetHashCode includes it.
+                // ManuallyDisabled is left out here and in GetHashCode: the invoice entry recomputes
+                // it from the stage thresholds after taking its snapshot at load.
                 return (this.IsActive == oStage.IsActive &&
                     this.StageID == oStage.StageID &&
                     this.ProcessID == oStage.ProcessID &&
@@ -139,9 +140,9 @@ namespace Abstracts.AP
         public override int GetHashCode()
         {
             // Field-by-field hash with the usual multiply-and-add mix, wrapped in unchecked so
-            // overflow wraps around instead of throwing. The two lists are hashed by reference, so
-            // equal stages holding different list instances can hash differently.
-            return (((((((((((((((((((unchecked(708408337 * -1521134295)
+            // overflow wraps around instead of throwing. The two lists contribute only their counts,
+            // so equal stages hash alike whatever list instances they hold.
+            return ((((((((((((((((((unchecked(708408337 * -1521134295)
                 + this.IsActive.GetHashCode()) * -1521134295
                 + this.StageID.GetHashCode()) * -1521134295
                 + this.ProcessID.GetHashCode()) * -1521134295
@@ -153,13 +154,12 @@ namespace Abstracts.AP
                 + this.ApprovalOrder.GetHashCode()) * -1521134295
                 + this.RequiresPrevious.GetHashCode()) * -1521134295
                 + this.IsDeleted.GetHashCode()) * -1521134295
-                + EqualityComparer<List<APWFStageParameterAbs>>.Default.GetHashCode(this.Parameters)) * -1521134295
+                + (this.Parameters == null ? 0 : this.Parameters.Count)) * -1521134295
                 + this.ReadOnly.GetHashCode()) * -1521134295
                 + this.Overridden.GetHashCode()) * -1521134295
-                + this.ManuallyDisabled.GetHashCode()) * -1521134295
                 + this.OGValue.GetHashCode()) * -1521134295
                 + this.CurrentValue.GetHashCode()) * -1521134295
-                + EqualityComparer<List<APInvoiceActionABS>>.Default.GetHashCode(this.PendingActions)) * -1521134295
+                + this.PendingActions.Count) * -1521134295
                 + this.LastActionTaken.GetHashCode()) * -1521134295
                 + this.ValueChanged.GetHashCode();
         }
@@ -317,15 +317,15 @@ namespace Abstracts.AP
             if (PendingActions.Count > 0)
             {
                 // A pending Cleared action also completes the stage. Otherwise each pending action
-                // adds one. For example, with ActionCount 3, one saved Cleared action and two
-                // pending non-Cleared actions gives 3 + 2 = 5.
+                // other than Reversed adds one. For example, with ActionCount 3, one saved Cleared
+                // action and two pending non-Cleared actions gives 3 + 2 = 5.
                 if (PendingActions.Any(a => a.ActionType == APEnums.WorkFlowActionTypes.Cleared))
                 {
                     iActionsCompleted = this.ActionCount;
                 }
                 else
                 {
-                    iActionsCompleted += this.PendingActions.Count;
+                    iActionsCompleted += this.PendingActions.Count(a => a.ActionType != APEnums.WorkFlowActionTypes.Reversed);
                 }
             }
 
@@ -568,16 +568,16 @@ namespace Abstracts.AP
         }
         public override int GetHashCode()
         {
-            // Stages and ClientIDs are hashed by reference, while Options uses its own value hash.
-            return ((((((((unchecked(-142932250 * -1521134295)
+            // ClientIDs contributes its distinct count and Options its own value hash. Stages are
+            // left out, since Equals lets this process hold stages the other lacks.
+            return (((((((unchecked(-142932250 * -1521134295)
                 + this.ProcessID.GetHashCode()) * -1521134295
                 + EqualityComparer<string>.Default.GetHashCode(this.DisplayName)) * -1521134295
                 + this.IsCurrent.GetHashCode()) * -1521134295
-                + EqualityComparer<List<int>>.Default.GetHashCode(this.ClientIDs)) * -1521134295
+                + (this.ClientIDs == null ? 0 : this.ClientIDs.Distinct().Count())) * -1521134295
                 + this.IsDefault.GetHashCode()) * -1521134295
                 + this.IsDeleted.GetHashCode()) * -1521134295
                 + this.ParentID.GetHashCode()) * -1521134295
-                + EqualityComparer<List<APStageAbs>>.Default.GetHashCode(this.Stages)) * -1521134295
                 + EqualityComparer<APWFAdditionalOptionsAbs>.Default.GetHashCode(this.Options);
         }
 
@@ -601,7 +601,9 @@ namespace Abstracts.AP
             else
             {
                 // Checks only that every stage in the other process is also in this one. Extra
-                // stages here do not make the processes unequal.
+                // stages here do not make the processes unequal: the invoice entry drops stages
+                // that do not apply (Post to GL on a cash-basis client) from the working copy and
+                // compares it with the snapshot taken at load.
                 if (this.Stages != null && oProcess.Stages != null)
                 {
                     foreach (APStageAbs stage in oProcess.Stages)
@@ -619,10 +621,10 @@ namespace Abstracts.AP
                 }
                 if (this.ClientIDs != null)
                 {
-                    // A set-style check in one direction only. Every one of this process's clients
-                    // must appear in the other's list. This throws if the other list is null while
-                    // this one is not.
-                    if (this.ClientIDs.Except(oProcess.ClientIDs).Any())
+                    // A set-style check in both directions. Each process's clients must appear in
+                    // the other's list, and a null list on the other side yields false.
+                    if (oProcess.ClientIDs == null || this.ClientIDs.Except(oProcess.ClientIDs).Any()
+                        || oProcess.ClientIDs.Except(this.ClientIDs).Any())
                     {
                         return false;
                     }
