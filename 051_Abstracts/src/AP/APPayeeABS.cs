@@ -49,9 +49,9 @@ namespace Abstracts.AP
         {
             if (oPayee == null)
                 return false;
-            // Address is checked only for null on this side. Its contents are never compared, so
+            // Address is checked only for null on both sides. Its contents are never compared, so
             // two payees whose addresses differ can still be equal.
-            if (this.Address == null && oPayee.Address != null)//there is the main option of there being no solid address for the payee
+            if ((this.Address == null) != (oPayee.Address == null))//there is the main option of there being no solid address for the payee
                 return false;//this is what we use to figure out if the class isnt equal if there exists an address variable within this header
 
             return this.PayeeID == oPayee.PayeeID
@@ -65,9 +65,9 @@ namespace Abstracts.AP
         }
         public override int GetHashCode()
         {
-            // Address content is hashed even though Equals never compares it. Payees that are
-            // equal can therefore hash differently when their addresses differ.
-            return (((((((unchecked(1553652574 * -1521134295 + PayeeID.GetHashCode()) * -1521134295 + System.Collections.Generic.EqualityComparer<string>.Default.GetHashCode(DisplayName)) * -1521134295 + System.Collections.Generic.EqualityComparer<string>.Default.GetHashCode(PayeeCode)) * -1521134295 + ClientID.GetHashCode()) * -1521134295 + PayeeType.GetHashCode()) * -1521134295 + AllowedPaymentTypes.GetHashCode()) * -1521134295 + Requires1099.GetHashCode()) * -1521134295 + InsuranceStatus.GetHashCode()) * -1521134295 + System.Collections.Generic.EqualityComparer<AddressABS>.Default.GetHashCode(Address);
+            // Only whether an address is present is hashed, matching Equals, which never compares
+            // address content.
+            return (((((((unchecked(1553652574 * -1521134295 + PayeeID.GetHashCode()) * -1521134295 + System.Collections.Generic.EqualityComparer<string>.Default.GetHashCode(DisplayName)) * -1521134295 + System.Collections.Generic.EqualityComparer<string>.Default.GetHashCode(PayeeCode)) * -1521134295 + ClientID.GetHashCode()) * -1521134295 + PayeeType.GetHashCode()) * -1521134295 + AllowedPaymentTypes.GetHashCode()) * -1521134295 + Requires1099.GetHashCode()) * -1521134295 + InsuranceStatus.GetHashCode()) * -1521134295 + (Address == null).GetHashCode();
         }
         #endregion
 
