@@ -21,7 +21,7 @@ namespace Abstracts.AR
 
         public override bool Equals(object obj)
         {
-            if (obj.GetType().IsSubclassOf(typeof(RentalInvoicePostingCodeAbs)))
+            if (obj != null && obj.GetType().IsSubclassOf(typeof(RentalInvoicePostingCodeAbs)))
             {
                 return this.Equals((RentalInvoicePostingCodeAbs)obj);
             }
