@@ -33,7 +33,7 @@ namespace Abstracts.AR
         public override bool Equals(object obj)
         {
 
-            if (obj.GetType().IsSubclassOf(typeof(RentalOwnerAPAbs)))
+            if (obj != null && obj.GetType().IsSubclassOf(typeof(RentalOwnerAPAbs)))
             {
                 return this.Equals((RentalOwnerAPAbs)obj);
             }
