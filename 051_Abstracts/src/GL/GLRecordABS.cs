@@ -49,7 +49,7 @@ namespace Abstracts.GL
 
         public override bool Equals(object obj)
         {
-            if (obj.GetType().IsSubclassOf(typeof(GLRecordABS)))
+            if (obj != null && obj.GetType().IsSubclassOf(typeof(GLRecordABS)))
             {
                 return this.Equals((GLRecordABS)obj);
             }
@@ -77,8 +77,11 @@ namespace Abstracts.GL
             {
                 return false;
             }
-            // The cost center is only checked when this line has one. If this side is null, any
-            // value on the other side is accepted.
+            // A null cost center matches only a null cost center on the other line.
+            if (CostCenterDisplay == null && oRecord.CostCenterDisplay != null)
+            {
+                return false;
+            }
             if (CostCenterDisplay != null && !CostCenterDisplay.Equals(oRecord.CostCenterDisplay))
             {
                 return false;
