@@ -45,7 +45,7 @@ namespace Abstracts.GL
 
         public override bool Equals(object obj)
         {
-            if (obj.GetType().IsSubclassOf(typeof(GLTransactionABS)))
+            if (obj != null && obj.GetType().IsSubclassOf(typeof(GLTransactionABS)))
             {
                 return this.Equals((GLTransactionABS)obj);
             }
@@ -54,8 +54,8 @@ namespace Abstracts.GL
         }
 
         /// <summary>
-        /// Each line of the other transaction must appear in this one. Extra lines on this side are
-        /// not checked. The check is skipped if either list is null.
+        /// Each line of the other transaction must appear in this one, and each line of this one must
+        /// appear in the other. The check is skipped if either list is null.
         /// </summary>
         public bool Equals(GLTransactionABS oTran)
         {
@@ -74,6 +74,13 @@ namespace Abstracts.GL
                         return false;
                     }
                 }
+                foreach (var oGLObj in GLRecords)
+                {
+                    if (!oTran.GLRecords.Contains(oGLObj))
+                    {
+                        return false;
+                    }
+                }
             }
             #endregion
 
@@ -85,7 +92,6 @@ namespace Abstracts.GL
             int iHashCode = 1824297826;
 
             iHashCode = iHashCode * -1521134295 + this.TCID.GetHashCode();
-            iHashCode = iHashCode * -1521134295 + EqualityComparer<List<GLRecordABS>>.Default.GetHashCode(this.GLRecords);
             iHashCode = iHashCode * -1521134295 + this.InvoiceID.GetHashCode();
             return iHashCode;
         }
