@@ -45,7 +45,7 @@ namespace Abstracts.General
 
         public override bool Equals(object obj)
         {
-            if (obj.GetType().IsSubclassOf(typeof(AccountDisplayObjABS)))
+            if (obj != null && obj.GetType().IsSubclassOf(typeof(AccountDisplayObjABS)))
             {
                 return this.Equals((AccountDisplayObjABS)obj);
             }
