@@ -21,7 +21,7 @@ namespace Abstracts.General
 
         public override bool Equals(object obj)
         {
-            if (obj.GetType().IsSubclassOf(typeof(AddressABS)))
+            if (obj != null && obj.GetType().IsSubclassOf(typeof(AddressABS)))
             {
                 return this.Equals((AddressABS)obj);
             }
@@ -33,7 +33,8 @@ namespace Abstracts.General
         /// </summary>
         public bool Equals(AddressABS oAddress)
         {
-            return (UnitNumber == oAddress.UnitNumber &&
+            return (oAddress != null &&
+                    UnitNumber == oAddress.UnitNumber &&
                     Address1 == oAddress.Address1 &&
                     Address2 == oAddress.Address2 &&
                     City == oAddress.City &&
