@@ -48,7 +48,6 @@ namespace Abstracts.General
 
             iHashCode = iHashCode * -1521134295 + this.CostCenterID.GetHashCode();
             iHashCode = iHashCode * -1521134295 + this.ClientID.GetHashCode();
-            iHashCode = iHashCode * -1521134295 + EqualityComparer<string>.Default.GetHashCode(this.Name);
             iHashCode = iHashCode * -1521134295 + this.CostCenterNumber.GetHashCode();
             iHashCode = iHashCode * -1521134295 + this.IsExpense.GetHashCode();
             return iHashCode;
