@@ -111,9 +111,9 @@ namespace Abstracts.General
 
         public override bool Equals(object obj)
         {
-            if (obj.GetType() == typeof(RolePropertyABS))
+            if (obj is RolePropertyABS)
             {
-                return false;
+                return Equals((RolePropertyABS)obj);
             }
             else
             {
@@ -133,7 +133,7 @@ namespace Abstracts.General
 
         public override int GetHashCode()
         {
-            return base.GetHashCode();
+            return unchecked(ID.GetHashCode() * -1521134295 + EqualityComparer<string>.Default.GetHashCode(Name));
         }
     }
 }
