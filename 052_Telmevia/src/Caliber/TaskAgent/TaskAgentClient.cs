@@ -178,7 +178,7 @@ namespace Caliber.TaskAgent
                                 if (response.Content != null)
                                 {
                                     var lockboxImportResponse = JsonConvert.DeserializeObject<LockboxImportResponse>(await response.Content.ReadAsStringAsync());
-                                    if (lockboxImportResponse.FileStatus == "Malformed") 
+                                    if (lockboxImportResponse?.FileStatus == "Malformed") 
                                     {
                                         // A Malformed file status is reported as a null result
                                         // instead of an exception, so callers must check for null.
@@ -581,8 +581,8 @@ namespace Caliber.TaskAgent
 
         public async Task<ThirdPartyCredential> GetCredentialByUsernameAsync(string username)
         {
-            // The username is appended to the path as given.
-            var endpointUrl = Url + $"/thirdpartycredential/username/" + username;
+            // The username is escaped and appended to the path.
+            var endpointUrl = Url + $"/thirdpartycredential/username/" + Uri.EscapeDataString(username);
             using (HttpClient client = new HttpClient())
             {
                 client.DefaultRequestHeaders.Add("Authorization", "Bearer " + _token);
