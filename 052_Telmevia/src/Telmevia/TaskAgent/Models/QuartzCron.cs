@@ -148,12 +148,11 @@ namespace Caliber.TaskAgent.Models
 
                 if (int.TryParse(Hour.Value, out hourValue) && int.TryParse(Minute.Value, out minuteValue))
                 {
-                    var utcDateTime = new DateTime(DateTime.Now.Year, DateTime.Now.Month, DateTime.Now.Day, hourValue, minuteValue, 0);
+                    var utcDateTime = value.ToUniversalTime();
 
-                    Hour.Value = utcDateTime.ToLocalTime().Hour.ToString();
-                    // The hour comes from the stored value converted, while the minute comes from
-                    // the assigned value.
-                    Minute.Value = value.Minute.ToString();
+                    Hour.Value = utcDateTime.Hour.ToString();
+                    // The hour and minute come from the assigned value converted to UTC.
+                    Minute.Value = utcDateTime.Minute.ToString();
                 }
             }
         }
