@@ -132,7 +132,7 @@ namespace Caliber.Desktop.Controls.DX
 
             // The list is rebuilt by PopulateGridView, so the new action's data source index is
             // mapped to its current row handle before focusing it.
-            int iHandle = gvActions.GetRowHandle(Actions.IndexOf(action));
+            int iHandle = gvActions.GetRowHandle(((System.Collections.IEnumerable)gcActions.DataSource).Cast<Abstracts.AP.APInvoiceActionABS>().ToList().IndexOf(action));
             gvActions.FocusedRowHandle = iHandle;
         }
 
@@ -142,6 +142,7 @@ namespace Caliber.Desktop.Controls.DX
         public void Clear()
         {
             Actions.Clear();
+            PopulateGridView();
         }
 
         /// <summary>
@@ -178,7 +179,7 @@ namespace Caliber.Desktop.Controls.DX
             // A negative data source index means no data row has focus, so null is returned
             // instead of indexing into Actions.
             return gvActions.GetDataSourceRowIndex(gvActions.FocusedRowHandle) >= 0
-                ? this.Actions[gvActions.GetDataSourceRowIndex(gvActions.FocusedRowHandle)]
+                ? (Abstracts.AP.APInvoiceActionABS)gvActions.GetRow(gvActions.FocusedRowHandle)
                 : null;
         }
 
@@ -202,7 +203,7 @@ namespace Caliber.Desktop.Controls.DX
             // after PopulateGridView runs again.
             gcActions.DataSource = this.Actions.ToList()
                                                     .OrderBy(a => a.ActionTakenDate)
-                                                    .OrderBy(a => a.ActionID);
+                                                    .ThenBy(a => a.ActionID);
 
             // Set filter on grid view
             FilterString = GetFilterString();
