@@ -150,32 +150,44 @@ namespace Caliber.Desktop.Controls.DX
         public void LoadNotes()
         {
             // _loading stops CallEditMade from raising EditMade while the notes are filled. If the
-            // load throws, for example from LoadDocuments, the flag stays true.
+            // load throws, for example from LoadDocuments, the flag is still cleared.
             _loading = true;
-            _notes.Clear();
-            DataSet dsNotes = new DataSet();
-            OleDbParameter[] oParams = new OleDbParameter[3];
-            oParams[0] = AlmeVo.BuildParam.BuildParam(OleDbType.Integer, _refType, "@RefType", ParameterDirection.Input, 0);
-            oParams[1] = AlmeVo.BuildParam.BuildParam(OleDbType.Integer, _refId, "@RefID", ParameterDirection.Input, 0);
-            oParams[2] = AlmeVo.BuildParam.BuildParam(OleDbType.Integer, _noteType, "@NoteType", ParameterDirection.Input, 0);
-
-            CaliberData.Data db = new CaliberData.Data();
-            string sMessage = null;
-            CaliberData.ConnectionParameters conParams = new CaliberData.ConnectionParameters(db.ConnectionString, db.URL, db.ConnectionType, new SharedObjects.Usr());
-            // If the note query fails, the list stays empty and no error is raised. A failed
-            // document query throws from LoadDocuments instead.
-            if (db.ExecuteSPFill("[LoadNotes]", ref oParams, "Notes", ref dsNotes, ref sMessage))
+            try
             {
-                foreach (DataRow dr in dsNotes.Tables[0].Rows)
+                _notes.Clear();
+                DataSet dsNotes = new DataSet();
+                OleDbParameter[] oParams = new OleDbParameter[3];
+                oParams[0] = AlmeVo.BuildParam.BuildParam(OleDbType.Integer, _refType, "@RefType", ParameterDirection.Input, 0);
+                oParams[1] = AlmeVo.BuildParam.BuildParam(OleDbType.Integer, _refId, "@RefID", ParameterDirection.Input, 0);
+                oParams[2] = AlmeVo.BuildParam.BuildParam(OleDbType.Integer, _noteType, "@NoteType", ParameterDirection.Input, 0);
+
+                CaliberData.Data db = new CaliberData.Data();
+                string sMessage = null;
+                CaliberData.ConnectionParameters conParams = new CaliberData.ConnectionParameters(db.ConnectionString, db.URL, db.ConnectionType, new SharedObjects.Usr());
+                // If the note query fails, the list stays empty and the error is logged and shown. A failed
+                // document query throws from LoadDocuments instead.
+                if (db.ExecuteSPFill("[LoadNotes]", ref oParams, "Notes", ref dsNotes, ref sMessage))
                 {
-                    Note n = new Note(conParams, dr);
-                    // Each note runs its own document query, so loading costs one round trip per
-                    // note.
-                    n.Documents.AddRange(this.LoadDocuments(n.NoteID, Enums.ObjectTypes.Note));
-                    _notes.Add(n);
+                    foreach (DataRow dr in dsNotes.Tables[0].Rows)
+                    {
+                        Note n = new Note(conParams, dr);
+                        // Each note runs its own document query, so loading costs one round trip per
+                        // note.
+                        n.Documents.AddRange(this.LoadDocuments(n.NoteID, Enums.ObjectTypes.Note));
+                        _notes.Add(n);
+                    }
+                }
+                else
+                {
+                    ErrorReporting.Functions er = new ErrorReporting.Functions();
+                    er.LogError(Enums.ObjectTypes.None, 0, sMessage, "DXNotesControl", "Method Name: LoadNotes()", _userId);
+                    XtraMessageBox.Show(sMessage);
                 }
             }
-            _loading = false;
+            finally
+            {
+                _loading = false;
+            }
         }
 
         private Document[] LoadDocuments(int iRefID, Enums.ObjectTypes eObjectType)
@@ -220,7 +232,7 @@ namespace Caliber.Desktop.Controls.DX
                 // The dialog edits a clone, so cancelling leaves the listed note unchanged. Only
                 // on OK is the edited copy written back into the list.
                 Note noteToEdit = n.Clone();
-                frmNote dlgNotes = new frmNote(ref noteToEdit, !bReadOnly, noteToEdit.Type, IsRental);
+                using (frmNote dlgNotes = new frmNote(ref noteToEdit, !bReadOnly, noteToEdit.Type, IsRental))
                 if (dlgNotes.ShowDialog() == DialogResult.OK)
                 {
                     n = dlgNotes.Note;
@@ -300,7 +312,7 @@ namespace Caliber.Desktop.Controls.DX
             newNote.NoteDate = DateTime.Now;
             newNote.BoardMembersOK = false;
             newNote.InternalViewOnly = true;
-            frmNote dlgNote = new frmNote(ref newNote, true, newNote.Type, IsRental);
+            using (frmNote dlgNote = new frmNote(ref newNote, true, newNote.Type, IsRental))
             if (dlgNote.ShowDialog() == DialogResult.OK)
             {
                 newNote = dlgNote.Note;
@@ -322,8 +334,11 @@ namespace Caliber.Desktop.Controls.DX
                 }
                 _notes.Add(newNote);
             }
-            // This refresh and EditMade also run when the dialog is cancelled, so the host sees an
-            // edit even though nothing changed.
+            else
+            {
+                return;
+            }
+            // This refresh and EditMade run only after a note has been added.
             gvNotes.RefreshData();
             UpdateNoteCount();
             if (newNote.Documents != null && newNote.Documents.Count > 0)
@@ -492,12 +507,13 @@ namespace Caliber.Desktop.Controls.DX
                     buttonCollection[2].ToolTip = "Delete Note";
                     buttonCollection[2].Tag = "Delete";
 
-                    // This runs before the button columns are added, so only the data columns
+                    // Columns with a button editor are skipped, so only the data columns
                     // become read-only. The button columns stay editable so their glyph buttons
                     // can be clicked.
                     foreach (GridColumn column in gvNotes.Columns)
                     {
-                        column.OptionsColumn.AllowEdit = false;
+                        if (!(column.ColumnEdit is RepositoryItemButtonEdit))
+                            column.OptionsColumn.AllowEdit = false;
                     }
                     foreach (DevExpress.XtraEditors.Controls.EditorButton button in buttonCollection)
                     {
