@@ -191,11 +191,11 @@ namespace CommonClasses
                 lineIndex++;
             }
             // When Address2 is present, the unit joins the line before it rather than taking its
-            // own line. If Address1, Name and InCareOf are all empty, lineIndex - 1 is -1 and this
-            // throws.
+            // own line. If Address1, Name and InCareOf are all empty, the unit takes its own line
+            // instead.
             if (!string.IsNullOrEmpty(UnitNumber))
             {
-                if (!string.IsNullOrEmpty(Address2))
+                if (!string.IsNullOrEmpty(Address2) && lineIndex > 0)
                     lines[lineIndex - 1] += ", " + UnitNumber;
                 else
                 {
