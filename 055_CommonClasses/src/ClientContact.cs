@@ -38,8 +38,12 @@ namespace CommonClasses
         public string Password { get; set; }
         public bool AuthorizedSigner { get; set; }
         public bool InvoiceApprover { get; set; }
-        public Bitmap Signature { get; set; }
-        public Bitmap Photo { get; set; }
+        public Bitmap Signature { get { return _signature; } set { _signature = value; _signatureSet = true; } }
+        public Bitmap Photo { get { return _photo; } set { _photo = value; _photoSet = true; } }
+        Bitmap _signature;
+        Bitmap _photo;
+        bool _signatureSet;
+        bool _photoSet;
         public bool SendLetters { get; set; }
         public List<ClientContactMembership> MemberOf { get; set; }
         public bool Sync { get; set; }
@@ -348,7 +352,9 @@ namespace CommonClasses
                     // download or failed decode returns false with the reason in eMsg.
                     System.IO.MemoryStream myMemoryStream = new System.IO.MemoryStream(signatureBits.Length);
                     myMemoryStream.Write(signatureBits, 0, signatureBits.Length);
-                    Signature = new Bitmap((System.IO.Stream)myMemoryStream);
+                    myMemoryStream.Position = 0;
+                    using (Bitmap b = new Bitmap((System.IO.Stream)myMemoryStream))
+                        Signature = new Bitmap(b);
                     myMemoryStream.Close();
                     myMemoryStream.Dispose();
 
@@ -376,7 +382,9 @@ namespace CommonClasses
                 {
                     System.IO.MemoryStream myMemoryStream = new System.IO.MemoryStream(signatureBits.Length);
                     myMemoryStream.Write(signatureBits, 0, signatureBits.Length);
-                    Photo = new Bitmap((System.IO.Stream)myMemoryStream);
+                    myMemoryStream.Position = 0;
+                    using (Bitmap b = new Bitmap((System.IO.Stream)myMemoryStream))
+                        Photo = new Bitmap(b);
                     myMemoryStream.Close();
                     myMemoryStream.Dispose();
 
@@ -406,24 +414,28 @@ namespace CommonClasses
                 {
                     byte[] signatureBits = null;
 
-                    System.IO.MemoryStream ms = new System.IO.MemoryStream();
-                    // The image is re-encoded from a copy as JPEG, so the stored bytes are JPEG
-                    // whatever format was loaded.
-                    Bitmap s = new Bitmap(Signature);
-                    s.Save(ms, ImageFormat.Jpeg);
-                    signatureBits = ms.ToArray();
+                    using (System.IO.MemoryStream ms = new System.IO.MemoryStream())
+                    {
+                        // The image is re-encoded from a copy as JPEG, so the stored bytes are JPEG
+                        // whatever format was loaded.
+                        using (Bitmap s = new Bitmap(Signature))
+                            s.Save(ms, ImageFormat.Jpeg);
+                        signatureBits = ms.ToArray();
 
-                    bool _return = d.UploadObject(signatureBits, "ClientContacts", "ClientContactID", "Signature", ref id, ref eMsg);
+                        bool _return = d.UploadObject(signatureBits, "ClientContacts", "ClientContactID", "Signature", ref id, ref eMsg);
 
-                    ms.Close();
-                    ms.Dispose();
-                    
-                    return _return;
+                        ms.Close();
+                        ms.Dispose();
+
+                        return _return;
+                    }
                 }
 
-                // Clearing the signature or the signer flag deletes the stored image. Saving a
-                // contact without a loaded Signature therefore removes the one already in the
+                // Clearing the signature or the signer flag deletes the stored image. A signer
+                // whose Signature was never loaded or assigned keeps the one already in the
                 // database.
+                if (AuthorizedSigner && !_signatureSet)
+                    return true;
                 return d.ExecuteSQL("EXEC DeleteClientContactSignature " + ClientContactID.ToString(), ref eMsg);
             }
             catch (Exception e)
@@ -448,8 +460,8 @@ namespace CommonClasses
                     byte[] signatureBits = null;
 
                     System.IO.MemoryStream ms = new System.IO.MemoryStream();
-                    Bitmap s = new Bitmap(Photo);
-                    s.Save(ms, ImageFormat.Jpeg);
+                    using (Bitmap s = new Bitmap(Photo))
+                        s.Save(ms, ImageFormat.Jpeg);
                     signatureBits = ms.ToArray();
 
                     bool _return = d.UploadObject(signatureBits, "ClientContacts", "ClientContactID", "Photo", ref id, ref eMsg);
@@ -460,8 +472,10 @@ namespace CommonClasses
                     return _return;
                 }
 
-                // A null Photo deletes the stored photo. The photo should be loaded before saving,
-                // or it is lost.
+                // An assigned null Photo deletes the stored photo. A photo that was never loaded
+                // or assigned is kept as stored.
+                if (!_photoSet)
+                    return true;
                 return d.ExecuteSQL("EXEC DeleteClientContactPhoto " + ClientContactID.ToString(), ref eMsg);
             }
             catch (Exception e)
