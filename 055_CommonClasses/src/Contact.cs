@@ -401,7 +401,16 @@ namespace CommonClasses
                 UnitNumber = this.UnitNumber,
                 Username1 = this.Username1,
                 Username2 = this.Username2,
-                ZipCode = this.ZipCode
+                ZipCode = this.ZipCode,
+                Renter = this.Renter,
+                RentalStartDate = this.RentalStartDate,
+                RentalEndDate = this.RentalEndDate,
+                CompanyName = this.CompanyName,
+                InCareOf = this.InCareOf,
+                ExternalKey = this.ExternalKey,
+                PreferredLanguageId = this.PreferredLanguageId,
+                DOB1Set = this.DOB1Set,
+                DOB2Set = this.DOB2Set
             };
         }
         /// <summary>
@@ -443,7 +452,9 @@ namespace CommonClasses
                     MemoryStream ms = new MemoryStream();
                     ms.Write(b, 0, b.Length);
                     if (b.Length > 1) {
-                        Photo1 = new Bitmap(ms);
+                        using (Bitmap tmp = new Bitmap(ms)) {
+                            Photo1 = new Bitmap(tmp);
+                        }
                     }
                     ms.Close();
                     ms.Dispose();
@@ -455,7 +466,9 @@ namespace CommonClasses
                         ms2 = new MemoryStream();
                         ms2.Write(b, 0, b.Length);
                         if (b.Length > 1) {
-                            Photo2 = new Bitmap(ms2);
+                            using (Bitmap tmp = new Bitmap(ms2)) {
+                                Photo2 = new Bitmap(tmp);
+                            }
                         }
                         ms2.Close();
                         ms2.Dispose();
@@ -664,6 +677,7 @@ namespace CommonClasses
                     // written from the copy rather than from the Bitmap held in Photo1.
                     Bitmap bm = new Bitmap(Photo1);
                     bm.Save(ms, ImageFormat.Jpeg);
+                    bm.Dispose();
                     bytes = ms.ToArray();
                 }
                 else {
@@ -683,6 +697,7 @@ namespace CommonClasses
                 if (Photo2 != null) {
                     Bitmap bm = new Bitmap(Photo2);
                     bm.Save(ms2, ImageFormat.Jpeg);
+                    bm.Dispose();
                     bytes = ms2.ToArray();
                 }
                 else {
