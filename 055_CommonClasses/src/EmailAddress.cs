@@ -98,7 +98,7 @@ namespace CommonClasses
             eMsg = "";
             Data data = new Data(cp);
             UserRefID = cp.User.RefID;
-            Email = Email.Replace("\r\n", ";");
+            Email = (Email ?? "").Replace("\r\n", ";");
             Email = Email.Replace("\r", ";");
             Email = Email.Replace("\n", ";");
             // A single pass only: ";;;" becomes ";;", not ";".
