@@ -97,9 +97,13 @@ namespace CommonClasses
 
                 System.IO.MemoryStream ms = new System.IO.MemoryStream();
                 ms.Write(img, 0, img.Length);
+                ms.Position = 0;
                 if (img.Length > 1)
                 {
-                    Photo = new Bitmap(ms);
+                    using (Bitmap b = new Bitmap(ms))
+                    {
+                        Photo = new Bitmap(b);
+                    }
                 }
                 ms.Close();
                 ms.Dispose();
@@ -144,8 +148,10 @@ namespace CommonClasses
                 if (Photo != null)
                 {
                     // The photo is copied and re-encoded as JPEG whatever its source format.
-                    Bitmap x = new Bitmap(Photo);
-                    x.Save(ms, ImageFormat.Jpeg);
+                    using (Bitmap x = new Bitmap(Photo))
+                    {
+                        x.Save(ms, ImageFormat.Jpeg);
+                    }
                     img = ms.ToArray();
                 }
                 else
