@@ -44,14 +44,16 @@ namespace CommonClasses
 
                 if (File.Exists(localPath))
                 {
-                    FileStream fileStream = new FileStream(localPath, FileMode.Open);
-                    DataContractSerializer serializer = new DataContractSerializer(fSettings.GetType());
+                    using (FileStream fileStream = new FileStream(localPath, FileMode.Open))
+                    {
+                        DataContractSerializer serializer = new DataContractSerializer(fSettings.GetType());
 
-                    fSettings = (object)serializer.ReadObject(fileStream);
+                        fSettings = (object)serializer.ReadObject(fileStream);
 
-                    fileStream.Flush();
-                    fileStream.Close();
-                    fileStream.Dispose();
+                        fileStream.Flush();
+                        fileStream.Close();
+                        fileStream.Dispose();
+                    }
                 }
             }
             catch (Exception) 
@@ -79,13 +81,19 @@ namespace CommonClasses
 
                 // The folder must already exist, as FileMode.Create does not create directories.
                 fileStream = new FileStream(gUserItemsPath.EndsWith("\\") ? gUserItemsPath : gUserItemsPath + "\\\\" + fHandler + "_settings.bin", FileMode.Create);
-                serializer = new DataContractSerializer(fSettings.GetType());
+                try
+                {
+                    serializer = new DataContractSerializer(fSettings.GetType());
 
-                serializer.WriteObject(fileStream, fSettings);
-                
-                fileStream.Flush();
-                fileStream.Close();
-                fileStream.Dispose();
+                    serializer.WriteObject(fileStream, fSettings);
+                    
+                    fileStream.Flush();
+                    fileStream.Close();
+                }
+                finally
+                {
+                    fileStream.Dispose();
+                }
                 fileStream = null;
             }
             catch (Exception) 
