@@ -64,6 +64,7 @@ namespace CommonClasses
                 {
                     System.IO.MemoryStream ms = new System.IO.MemoryStream();
                     ms.Write(Logo, 0, Logo.Length);
+                    ms.Position = 0;
                     
                     return new Bitmap(ms);
                 }
@@ -82,6 +83,7 @@ namespace CommonClasses
         public HeaderLogo(ConnectionParameters _cp)
         {
             cp = _cp;            
+            UserRefID = cp.User.RefID;
         }
 
         /// <summary>
@@ -193,7 +195,7 @@ namespace CommonClasses
                 {
                     LoadFile();
                 }
-                if (Logo.Length == 0)
+                if (Logo == null || Logo.Length == 0)
                 {
                     return true;
                 }
@@ -252,7 +254,9 @@ namespace CommonClasses
                 ms.Write(Logo, 0, Logo.Length - 1);
                 ms.Position = 0;
 
-                Bitmap orig = new Bitmap(System.Drawing.Image.FromStream(ms));
+                System.Drawing.Image decoded = System.Drawing.Image.FromStream(ms);
+                Bitmap orig = new Bitmap(decoded);
+                decoded.Dispose();
                 // Format follows the file extension: ".gif" and ".bmp" keep their format, anything
                 // else is saved as JPEG. The comparison is case-sensitive.
                 ImageFormat imgType = ImageFormat.Jpeg;
@@ -269,7 +273,9 @@ namespace CommonClasses
                 ms.Dispose();
 
                 Bitmap img = new Bitmap(orig);
+                orig.Dispose();
                 img.Save(fileName, imgType);
+                img.Dispose();
                 mFilePath = fileName;
 
                 return true;
