@@ -192,7 +192,7 @@ namespace CommonClasses
 				OleDbParameter[] _params = this.LoadDBParameters();
 
 				bool _b = odata.ExecuteSP("SaveMailingMatrixSetting", ref _params, ref eMsg);
-				return !_b;
+				return _b;
 			}
 			catch (Exception ex)
 			{
