@@ -388,7 +388,7 @@ namespace CommonClasses
 				OleDbParameter[] _params = this.LoadUpdateDBParameters();
 				bool _b = odata.ExecuteSP("UpdateNoteText", ref _params, ref eMsg);
 
-				return !_b;
+				return _b;
 			}
 			catch (Exception ex)
 			{
@@ -449,7 +449,10 @@ namespace CommonClasses
 				Category = this.Category,
 				CreateDate = this.CreateDate,
 				State = this.State,
-				NoteID = this.NoteID
+				NoteID = this.NoteID,
+				RefID = this.RefID,
+				ModifiedByName = this.ModifiedByName,
+				Recurring = this.Recurring
 			};
 			foreach (Document doc in this.Documents)
 			{
@@ -494,7 +497,7 @@ namespace CommonClasses
 					return false;
 				}
 				// The Documents getter never returns null, so this always reloads the source
-				// note's documents, not the new note's.
+				// note's documents, which the caller then duplicates onto the new note.
 				if (this.Documents != null)
 				{
 					return this.LoadDocuments(ref eMsg);
@@ -534,7 +537,7 @@ namespace CommonClasses
 
 				}
 				// An unsaved note (NoteID 0) gets an empty list without a query. A failed fill
-				// also leaves the list empty and still returns true.
+				// leaves the list empty and returns false.
 				if (this.NoteID > 0)
 				{
 					_sSQL = "EXEC LoadDocuments " + (int)_refType + ", " + this.NoteID.ToString();
@@ -544,6 +547,10 @@ namespace CommonClasses
 						{
 							Documents.Add(new Document(dr));
 						}
+					}
+					else
+					{
+						return false;
 					}
 				}
 				return true;
