@@ -114,7 +114,8 @@ namespace CommonClasses
                 // With zero or one byte returned, nothing is decoded and Photo keeps its current
                 // value.
                 if (b.Length > 1)
-                    Photo = new Bitmap(ms);
+                    using (Bitmap loaded = new Bitmap(ms))
+                        Photo = new Bitmap(loaded);
 
                 // Close down memory stream
                 ms.Close();
@@ -159,8 +160,8 @@ namespace CommonClasses
                 {
                     // Copies into a new Bitmap before encoding, so the JPEG is written from the
                     // copy and not from Photo directly.
-                    Bitmap bm = new Bitmap(Photo);
-                    bm.Save(ms, System.Drawing.Imaging.ImageFormat.Jpeg);
+                    using (Bitmap bm = new Bitmap(Photo))
+                        bm.Save(ms, System.Drawing.Imaging.ImageFormat.Jpeg);
 
                     b = ms.ToArray();
                 }
