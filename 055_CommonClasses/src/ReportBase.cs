@@ -204,6 +204,7 @@ namespace CommonClasses
                             URL = new Uri(mFilePath);
                         }
 
+                        System.IO.Directory.CreateDirectory(_UserSettingsPath + "Reports");
                         // FileMode.Create truncates any file already at this path; the stream
                         // stays open until CloseStream is called.
                         fs = new System.IO.FileStream(mFilePath, System.IO.FileMode.Create, System.IO.FileAccess.ReadWrite);
@@ -212,8 +213,8 @@ namespace CommonClasses
                         // of LocalFilePath or URL may open it before CloseStream.
                         sw.AutoFlush = true;
                     }
-                    // The folder check runs after the FileStream is opened, so on a first run with
-                    // no Reports folder the open above throws and that first line is lost.
+                    // The folder is created before the FileStream is opened, so this check
+                    // normally finds it present.
                     if (!System.IO.Directory.Exists(_UserSettingsPath + "Reports"))
                     {
                         System.IO.Directory.CreateDirectory(_UserSettingsPath + "Reports");
@@ -272,9 +273,8 @@ namespace CommonClasses
 
             try
             {
-                // The name comes from the report ID looked up in the ReportTypes enum; an ID with
-                // no matching member gives a null name.
-                var sReportName = Enum.GetName(typeof(AlmeVo.Enums.ReportTypes), reportID);
+                // The name comes from the report type looked up in the ReportTypes enum.
+                var sReportName = Enum.GetName(typeof(AlmeVo.Enums.ReportTypes), rt);
                 var sUserName = _cp.User.Username;
                 _logger
                     .ForContext("event", "report_generated", destructureObjects: false)
@@ -302,7 +302,7 @@ namespace CommonClasses
 
                 var ds = new DataSet();
                 // Loads a saved report's HTML; if several rows come back, the last one wins, and
-                // any failure leaves mHTML empty without notice.
+                // any failure leaves mHTML empty.
                 d.SelectFill("EXEC LoadReportByID " + reportID.ToString(), "Report", ref ds, ref eMsg);
                 foreach (DataRow r in ds.Tables["Report"].Rows)
                 {
@@ -311,6 +311,7 @@ namespace CommonClasses
             }
             catch (Exception ex)
             {
+                _logger.Error(ex, "Failed to load report id {ReportID}: {ErrorMessage}", reportID, eMsg);
             }
         }
 
@@ -446,6 +447,7 @@ namespace CommonClasses
 
         public virtual bool RunExcelReport(ref string eMsg)
         {
+            Microsoft.Office.Interop.Excel.Application xlApp = null;
             try
             {
                 var ReportDir = StaticObjects.Classes.UnifiedUserSettingsPath.gUnifiedUserSettingsPath + @"Reports\";
@@ -474,7 +476,7 @@ namespace CommonClasses
 
                 // This CLSID creates Excel by COM directly, so Excel must be installed on the
                 // machine.
-                Microsoft.Office.Interop.Excel.Application xlApp = (Microsoft.Office.Interop.Excel.Application)Activator.CreateInstance(
+                xlApp = (Microsoft.Office.Interop.Excel.Application)Activator.CreateInstance(
                        Type.GetTypeFromCLSID(new Guid("00024500-0000-0000-C000-000000000046")));
 
                 // Turning alerts off stops Excel from showing prompts, such as overwrite or format
@@ -559,6 +561,18 @@ namespace CommonClasses
             }
             catch (Exception ex)
             {
+                if (xlApp != null)
+                {
+                    try
+                    {
+                        xlApp.Quit();
+                        StaticMethods.ReleaseObject(xlApp);
+                    }
+                    catch (Exception)
+                    {
+                    }
+                }
+
                 eMsg = ex.Message;
                 return false;
             }
