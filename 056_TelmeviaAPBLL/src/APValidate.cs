@@ -37,8 +37,8 @@ namespace Telmevia.AP.BLL
             if (!LastModified.HasValue) { return; }
 
             // Times within one second of each other count as equal, so 10:00:00.4 and 10:00:00.9
-            // pass while 10:00:00 and 10:00:02 fail. A null memLastModified fails the cast here.
-            if (Math.Abs(((DateTime)memLastModified - (DateTime)LastModified).TotalSeconds) > 1)
+            // pass while 10:00:00 and 10:00:02 fail. A null memLastModified counts as a mismatch.
+            if (!memLastModified.HasValue || Math.Abs(((DateTime)memLastModified - (DateTime)LastModified).TotalSeconds) > 1)
             {
                 // Without a known editor the exception is raised with no details.
                 if (string.IsNullOrWhiteSpace(ModifiedBy))
