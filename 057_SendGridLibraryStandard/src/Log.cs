@@ -23,8 +23,8 @@ namespace SendGridLibraryStandard
 				StreamWriter w;
 					
 				w = File.AppendText("c:\\temp\\sendgrid.log");
-				// No newline is written, so successive entries run together on one line.
-				w.Write(DateTime.Now.ToString() + " [" + customerId.ToString() + "]:  " + msg);
+				// Each entry is written on its own line.
+				w.WriteLine(DateTime.Now.ToString() + " [" + customerId.ToString() + "]:  " + msg);
 				w.Flush();
 				w.Close();
 				w.Dispose();
