@@ -145,9 +145,8 @@ namespace SendGridLibraryStandard
                 addresses = message.To.ToList();
                 foreach (var rec in message.Bcc.Distinct())
                 {
-                    // A Bcc is dropped when its address is a substring of any To address, so a
-                    // shorter address can be skipped by a longer unrelated one.
-                    if (addresses.Find(x => x.Address.Contains(rec.Address)) == null)
+                    // A Bcc is dropped when its address matches any To address.
+                    if (addresses.Find(x => string.Equals(x.Address, rec.Address, StringComparison.OrdinalIgnoreCase)) == null)
                     {
                         msg.AddBcc(rec.Address, rec.DisplayName);
                     }
@@ -167,9 +166,9 @@ namespace SendGridLibraryStandard
 
                 foreach (var rec in message.CC.Distinct())
                 {
-                    // A Cc is dropped if its address appears within any To or Bcc address, so each
+                    // A Cc is dropped if its address matches any To or Bcc address, so each
                     // recipient lands in one field.
-                    if (addresses.Find(x => x.Address.Contains(rec.Address)) == null && bcc.Find(x => x.Address.Contains(rec.Address)) == null)
+                    if (addresses.Find(x => string.Equals(x.Address, rec.Address, StringComparison.OrdinalIgnoreCase)) == null && bcc.Find(x => string.Equals(x.Address, rec.Address, StringComparison.OrdinalIgnoreCase)) == null)
                     {
                         msg.AddCc(rec.Address, rec.DisplayName);
                     }
