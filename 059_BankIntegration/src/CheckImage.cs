@@ -43,7 +43,10 @@ namespace BankIntegration
                     // before Bitmap reads it, or Bitmap would see no data.
                     stream.Write(bytes, 0, bytes.Length);
                     stream.Position = 0;
-                    return new Bitmap(stream);
+                    using (var decoded = new Bitmap(stream))
+                    {
+                        return new Bitmap(decoded);
+                    }
                 }
                 catch (Exception ex)
                 {
