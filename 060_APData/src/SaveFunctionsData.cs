@@ -570,7 +570,7 @@ namespace APData
 
             Params.Add(BuildParam(OleDbType.Boolean, bRejected, "@Rejected", ParameterDirection.Input, 0));
             Params.Add(BuildParam(OleDbType.Date, dtRejectedDate, "@RejectedDate", ParameterDirection.Input, 0));
-            Params.Add(BuildParam(OleDbType.Integer, eRejectedByType, "@RejectedBy", ParameterDirection.Input, 0));
+            Params.Add(BuildParam(OleDbType.Integer, iRejectedBy, "@RejectedBy", ParameterDirection.Input, 0));
             Params.Add(BuildParam(OleDbType.Integer, eRejectedByType, "@RejectedByRefType", ParameterDirection.Input, 0));
 
             // A null rejection reason is replaced by an empty string, so the procedure always
@@ -886,7 +886,7 @@ namespace APData
                 string errorMsg = "Error saving documents to the database. The following documents were not saved (";
 
                 for (int i = 0; i < docErrors.Count; i++)
-                    errorMsg += docErrors[i];
+                    errorMsg += (i > 0 ? ", " : "") + docErrors[i];
 
                 errorMsg += ")";
 
@@ -1005,7 +1005,7 @@ namespace APData
             // Create and save params
             OleDbParameter[] paymentParams = SavePaymentParameters(iPaymentID, iClientID, iPaymentAccountID, iPaymentCostCenterID, sPayeeName, payeeTypeID, iPayeeID,
                 paymentTypeID, iCheckNumber, dPaymentAmount, dtPaymentDate, sMemo, sPayeeAddress, bPrinted, iGLTransactionID, accountingBasisID,
-                bVoided, iBatchID, manualCheck, false, iCheckNumberSeries, iVoidGLTransactionID, bOverrideValidation);
+                bVoided, iBatchID, manualCheck, bFromAPI, iCheckNumberSeries, iVoidGLTransactionID, bOverrideValidation);
 
             Dictionary<string, DataTable> tableInputs = new Dictionary<string, DataTable>();
 
@@ -1046,8 +1046,7 @@ namespace APData
                         List<ValidationErrorCode> validationErrors = new List<ValidationErrorCode>();
 
                         // When the validation query returns no "results" table, or no row with an
-                        // ErrorCode, nothing is thrown. Execution then falls through to the new-ID
-                        // lookup even though the save reported failure.
+                        // ErrorCode, an InvalidPaymentException carrying the save's message is thrown.
                         if (ds.Tables["results"] != null)
                         {                       
                             foreach (DataRow errorRow in ds.Tables["results"].Rows)
@@ -1088,6 +1087,11 @@ namespace APData
                                     throw new PaymentValidationException(validationErrors.ToArray());
                                 }
                             }                            
+                        }
+
+                        if (validationErrors.Count == 0)
+                        {
+                            throw new InvalidPaymentException(errorMsg);
                         }
                     }
                     else
