@@ -71,16 +71,15 @@ namespace LanbeDex.Helpers
                         name = pi.Name;
                     }
 
-                    // Each pair starts with '&'. Values are appended as they are, without URL
-                    // encoding.
-                    sb.AppendFormat("&{0}={1}", name, GetStringValue(qdata));
+                    // Each pair starts with '&'. Values are URL encoded before they are appended.
+                    sb.AppendFormat("&{0}={1}", name, Uri.EscapeDataString(GetStringValue(qdata)));
                 }
             }
 
-            // Adds '?' before the first pair unless the text already ends in '?'. E.g. "base" with
+            // Adds '?' before the first pair unless the text before it already contains '?'. E.g. "base" with
             // PmcCouponId "A" and HoaCouponId "B" gives "base?&pmcCouponId=A&hoaCouponId=B" at
             // this point.
-            if (sb.Length > index && (index == 0 || sb[index - 1] != '?'))
+            if (sb.Length > index && (index == 0 || sb.ToString(0, index).IndexOf('?') < 0))
                 sb.Insert(index, '?');
 
             // clean up extra '&' or '?'
