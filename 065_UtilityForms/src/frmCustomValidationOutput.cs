@@ -115,7 +115,7 @@ namespace UtilityForms
 
         /// <summary>
         /// Starts a new output with no stored columns; loadForm is not called here, so the controls
-        /// keep their designer defaults.
+        /// other than the stop file list keep their designer defaults.
         /// </summary>
         public frmCustomValidationOutput(string cnSTR, string wsURL, Enums.ConnectionTypes cnType, int userID)
         {
@@ -126,6 +126,7 @@ namespace UtilityForms
             mCF = new CustomFile(userID, mCDP);
             mUserID = userID;
             mNewOutput = true;
+            loadStopFiles();
         }
         /// <summary>
         /// Opens an existing CustomFile. mNewOutput keeps its default of false, which makes
@@ -345,6 +346,7 @@ namespace UtilityForms
                 OleDbParameter[] param = (OleDbParameter[])val.ToArray(typeof(OleDbParameter));
                 if (!mDT.ExecuteSPFill("[LoadCustomFileColumns]", ref param, "cols", ref dSource, ref err))
                 {
+                    XtraMessageBox.Show(err, "Caliber", MessageBoxButtons.OK, MessageBoxIcon.Error);
                     return false;
                 }
                 msource = dSource.Tables["cols"];
@@ -403,8 +405,9 @@ namespace UtilityForms
                 gvSource.BestFitColumns();
                 gvDest.BestFitColumns();
             }
-            catch (Exception)
+            catch (Exception ex)
             {
+                XtraMessageBox.Show(ex.ToString(), "Caliber", MessageBoxButtons.OK, MessageBoxIcon.Error);
                 return false;
             }
 
@@ -425,6 +428,7 @@ namespace UtilityForms
                 OleDbParameter[] param = (OleDbParameter[])val.ToArray(typeof(OleDbParameter));
                 if (!mDT.ExecuteSPFill("[LoadAllCustomFileColumnSettings]", ref param, "settings", ref dSource, ref err))
                 {
+                    XtraMessageBox.Show(err, "Caliber", MessageBoxButtons.OK, MessageBoxIcon.Error);
                     return;
                 }
                 if (dSource.Tables["settings"].Rows.Count > 0)
@@ -450,8 +454,9 @@ namespace UtilityForms
                     }
                 }
             }
-            catch (Exception)
+            catch (Exception ex)
             {
+                XtraMessageBox.Show(ex.ToString(), "Caliber", MessageBoxButtons.OK, MessageBoxIcon.Error);
                 return;
             }
         }
@@ -612,6 +617,10 @@ namespace UtilityForms
             {
                 // The icon is set before ItemArray is copied so the new output row shows the
                 // config button. Remove must come after the copy because the copy reads the row.
+                if (mDeleteList != null && selRow["props"] != DBNull.Value)
+                {
+                    mDeleteList.Remove((CustomFileColumnSetting)selRow["props"]);
+                }
                 selRow["config"] = imgcoll.Images[0];
                 mdest.Rows.Add(selRow.ItemArray);
                 msource.Rows.Remove(selRow);
@@ -1056,6 +1065,7 @@ namespace UtilityForms
                     {
                         mCF.ChildFileID = frm.mCF.CustomFileID;
                     }
+                    frm.Dispose();
                 }
                 else
                 {
@@ -1086,6 +1096,7 @@ namespace UtilityForms
                     mCF.ChildFileID = frm.mCF.CustomFileID;
                     loadStopFiles();
                 }
+                frm.Dispose();
             }
             catch (Exception ex)
             {
