@@ -90,8 +90,8 @@ namespace MibeNo.Helpers
                 }
 
                 // Each pair is written with a leading '&'. The fix-up below turns the first '&'
-                // into '?'. Values are appended as returned by GetStringValue.
-                sb.AppendFormat("&{0}={1}", name, GetStringValue(value));
+                // into '?'. Values are escaped after conversion by GetStringValue.
+                sb.AppendFormat("&{0}={1}", name, Uri.EscapeDataString(GetStringValue(value)));
             }
 
             // check if coming from an empty string builder
