@@ -179,6 +179,7 @@ namespace MibeNo
             {
                 result.StatusCode = System.Net.HttpStatusCode.BadRequest;
                 result.ReasonPhrase = "No response.";
+                response?.Dispose();
                 return result;
             }
 
@@ -196,6 +197,7 @@ namespace MibeNo
                 {
                     result.StatusCode = System.Net.HttpStatusCode.InternalServerError;
                     result.ReasonPhrase = err.Message;
+                    response.Dispose();
                     return result;
                 }
             }
@@ -203,6 +205,7 @@ namespace MibeNo
             // response, never from the JSON body.
             result.StatusCode = response.StatusCode;
             result.ReasonPhrase = response.ReasonPhrase;
+            response.Dispose();
 
             return result;
         }
