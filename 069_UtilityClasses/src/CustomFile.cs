@@ -171,7 +171,7 @@ namespace UtilityClasses
             loadWithID(fileID);
             // Columns load using the CustomFileID set by loadWithID, not fileID, so a failed or
             // empty load queries columns for ID 0.
-            string erMsg = ""; loadColumns(ref erMsg);
+            string erMsg = ""; if (!loadColumns(ref erMsg)) { this.mErmsg = erMsg; }
         }
 
 
@@ -181,7 +181,7 @@ namespace UtilityClasses
             mCDP = new CaliberDataProperties(connString, wsURL, connType);
             mUserID = userID;
             loadWithID(fileID);
-            string erMsg = ""; loadColumns(ref erMsg);
+            string erMsg = ""; if (!loadColumns(ref erMsg)) { this.mErmsg = erMsg; }
         }
 
         /// <summary>
