@@ -126,10 +126,11 @@ namespace UtilityClasses
                 }
                 
                 // The column ID is filled in before its settings are saved; a new settings record
-                // is not given that ID here.
+                // is given that ID here.
                 if (this.CustomColumnID == 0)
                 {
                     this.CustomColumnID = outID;
+                    this.ColumnSettings.CustomColumnID = outID;
                 }
                 // ColumnSettings is null if loading failed or this object came from the cdp-only
                 // constructor, and this call then throws into the catch.
