@@ -86,13 +86,13 @@ namespace Caliber.GLModels
                 this.Amount = (decimal)oDataRow["Amount"];
                 this.Deleted = Convert.ToBoolean(oDataRow["IsDeleted"]);
                 this.CreatedDate = (DateTime)oDataRow["DateCreated"];
-                // A DataRow returns DBNull.Value rather than null for empty cells, so these null
-                // checks always pass and a DBNull cell makes the cast throw.
-                if (oDataRow["PostingDate"] != null)
+                // A DataRow returns DBNull.Value rather than null for empty cells, so these checks
+                // use IsNull.
+                if (!oDataRow.IsNull("PostingDate"))
                 {
                     this.PostingDate = (DateTime)oDataRow["PostingDate"];
                 }
-                if (oDataRow["Source"] != null)
+                if (!oDataRow.IsNull("Source"))
                 {
                     // The stored number is cast straight to the enum; a boxed value of another
                     // numeric type throws, and an undefined number still succeeds.
@@ -104,23 +104,23 @@ namespace Caliber.GLModels
                     CreateEmptyClass oCECObj = new CreateEmptyClass();
                     this.CostCenterDisplay = oCECObj.GetCostCenterDisplayObj();
                 }
-                if (oDataRow["CostCenterID"] != null)
+                if (!oDataRow.IsNull("CostCenterID"))
                 {
                     this.CostCenterDisplay.CostCenterID = (int)oDataRow["CostCenterID"];
                 }
-                if (oDataRow["Description"] != null)
+                if (!oDataRow.IsNull("Description"))
                 {
                     this.Description = (string)oDataRow["Description"];
                 }
-                if (oDataRow["Reconciled"] != null)
+                if (!oDataRow.IsNull("Reconciled"))
                 {
                     this.Reconciled = (bool)oDataRow["Reconciled"];
                 }
-                if (oDataRow["ReconciledID"] != null)
+                if (!oDataRow.IsNull("ReconciledID"))
                 {
                     this.ReconcileID = (int)oDataRow["ReconciledID"];
                 }
-                if (oDataRow["CreatedBy"] != null)
+                if (!oDataRow.IsNull("CreatedBy"))
                 {
                     this.CreatedBy = (int)oDataRow["CreatedBy"];
                 }
