@@ -90,9 +90,14 @@ namespace APForms.Forms
                 };
                 document.UniqueName = document.CreateUniqueName(System.IO.Path.GetFileName(document.DocPath));
                 error = string.Empty;
-                // Any load failure is written to error, which is not checked here. The document is
-                // still added to the invoice and to the grid.
+                // Any load failure is written to error. The document is then not added to the
+                // invoice or to the grid.
                 document.LoadBin(filename, ref error);
+                if (!string.IsNullOrEmpty(error))
+                {
+                    XtraMessageBox.Show(error, "Attach to Invoice", MessageBoxButtons.OK, MessageBoxIcon.Error);
+                    return;
+                }
 
                 if (lcgTabs.SelectedTabPage != lcgNotesDocs)
                     lcgTabs.SelectedTabPage = lcgNotesDocs;  
@@ -208,6 +213,8 @@ namespace APForms.Forms
             // Get the target stage and the current process
             stage = _invoiceEntry.GetProcess().Stages.FirstOrDefault(s => s.Type == eType);
             process = _invoiceEntry.GetProcess();
+            if (stage == null)
+                return;
 
             // Open the form to edit required approvals
             var frm = new frmEditRequiredApprovals(process, (APStageAbs)stage.Clone());
