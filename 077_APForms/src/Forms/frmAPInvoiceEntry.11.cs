@@ -54,9 +54,8 @@ namespace APForms.Forms
                     // allows an override, the code goes on to SaveInvoice.
                     if (errors.Any(er => !er.AllowOverride()))
                     {
-                        // Only the first error is shown. That may be an overridable one, even
-                        // though a different error caused the block.
-                        XtraMessageBox.Show(errors[0].Message, "Invoice Not Valid", MessageBoxButtons.OK, MessageBoxIcon.Error);
+                        // Only the first error that cannot be overridden is shown.
+                        XtraMessageBox.Show(errors.First(er => !er.AllowOverride()).Message, "Invoice Not Valid", MessageBoxButtons.OK, MessageBoxIcon.Error);
                         return;
                     }
 
