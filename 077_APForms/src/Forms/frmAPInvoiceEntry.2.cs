@@ -567,8 +567,7 @@ namespace APForms.Forms
         }
 
         /// <summary>
-        /// The errors collected by this helper are never read, so failures reported through it are
-        /// not surfaced.
+        /// Any error collected by the helper is shown to the user after the reload.
         /// </summary>
         private void ReloadClientVendorIDs(List<APClientDisplayAbs> lClients)
         {
@@ -578,6 +577,8 @@ namespace APForms.Forms
             {
                 ErrorHelperABS helper = new ErrorHelperABS();
                 new LoadFunctionsBusiness(_invoiceEntry.APConn).ReloadClientVendorIDs(lClients, helper);
+                if (helper.SomethingWrong)
+                    XtraMessageBox.Show(helper.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error);
             }
             catch (Exception x)
             {
