@@ -614,6 +614,14 @@ namespace APForms.Forms
                             helper.FunctionName = "ucLineItems.LoadAccounts";
                             helper.SomethingWrong = true;
                         }
+
+                        if (helper.SomethingWrong)
+                        {
+                            _WeHaveAProblem = true;
+
+                            LogError(helper.Message, "bgLoadAccounts");
+                            XtraMessageBox.Show("An error occurred while loading the Accounts.", "Load AP Invoice", MessageBoxButtons.OK, MessageBoxIcon.Error);
+                        }
                     }
                     else
                     {
@@ -625,9 +633,12 @@ namespace APForms.Forms
                         XtraMessageBox.Show("An error occurred while loading the Accounts.", "Load AP Invoice", MessageBoxButtons.OK, MessageBoxIcon.Error);
                     }
                 }
-                catch (Exception)
+                catch (Exception ex)
                 {
+                    _WeHaveAProblem = true;
 
+                    LogError(ex, "bgLoadAccounts");
+                    XtraMessageBox.Show("An error occurred while loading the Accounts.", "Load AP Invoice", MessageBoxButtons.OK, MessageBoxIcon.Error);
                 }
                 finally
                 {
