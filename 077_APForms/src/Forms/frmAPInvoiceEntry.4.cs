@@ -97,6 +97,13 @@ namespace APForms.Forms
                         _helper.FunctionName = "ucInfo.LoadCostCenters - 2";
                         _helper.SomethingWrong = true;
                     }
+
+                    if (_helper.SomethingWrong)
+                    {
+                        _WeHaveAProblem = true;
+                        LogError(_helper.Message, "bgLoadCostCenters");
+                        XtraMessageBox.Show("An error occurred while loading the Cost Centers.", "Load AP Invoice", MessageBoxButtons.OK, MessageBoxIcon.Error);
+                    }
                 }
                 else
                 { 
@@ -177,12 +184,15 @@ namespace APForms.Forms
                 if (!_helper.SomethingWrong)
                 {
                     // This is reached only when the background load reported no problem. A failure
-                    // here is recorded on the helper but not shown to the user.
+                    // here is recorded on the helper, logged and shown to the user.
                     if (!ucInfo.LoadPaymentTerms(_invoiceEntry.PaymentTerms, ref msg))
                     {
                         _helper.Message = msg;
                         _helper.FunctionName = "ucInfo.LoadPaymentTerms";
                         _helper.SomethingWrong = true;
+                        _WeHaveAProblem = true;
+                        LogError(_helper.Message, "bgLoadPaymentTerms");
+                        XtraMessageBox.Show("An error occurred while loading the Payment Terms.", "Load AP Invoice", MessageBoxButtons.OK, MessageBoxIcon.Error);
                     }
                 }
                 else
@@ -268,8 +278,7 @@ namespace APForms.Forms
                         _helper.FunctionName = "ucInfo.LoadClients";
                         _helper.SomethingWrong = true;
 
-                        // This failure is logged immediately under the given name, unlike the
-                        // other panel-fill failures in this file.
+                        // This failure is logged immediately under the given name.
                         LogError(_helper.Message, "bgLoadAccounts");
                     }
                 }
@@ -365,6 +374,9 @@ namespace APForms.Forms
                         _helper.Message = msg;
                         _helper.FunctionName = "ucInfo.LoadPayees";
                         _helper.SomethingWrong = true;
+                        _WeHaveAProblem = true;
+                        LogError(_helper.Message, "bgLoadPayees");
+                        XtraMessageBox.Show("An error occurred while loading the Payees.", "Load AP Invoice", MessageBoxButtons.OK, MessageBoxIcon.Error);
                     }
                 }
                 else
