@@ -302,6 +302,10 @@ namespace APForms.Forms
                             return errs;
                         }
                     }
+                    else
+                    {
+                        errs.Clear();
+                    }
                 }
 
                 return errs;
@@ -444,9 +448,15 @@ namespace APForms.Forms
                 {
                     SaveInvoice(APStatic.Enums.InvoiceValidationState.Save, false);
                 }
-                catch (Exception)
+                catch (Caliber.Exceptions.UserCanceledException) { }
+                catch (Caliber.Exceptions.PaymentValidationException)
                 {
-
+                    DevExpress.XtraEditors.XtraMessageBox.Show("The invoice was saved, but the payment was not posted because it could not be validated. This invoice can be paid by clicking the 'Make a Payment' button or from the invoice viewer.", "Payment not posted.", MessageBoxButtons.OK, MessageBoxIcon.Error);
+                }
+                catch (Exception ex)
+                {
+                    new ErrorReporting.Functions().LogError(ex, "btnSaveNew_Click", _invoiceEntry.APConn.UserID);
+                    DevExpress.XtraEditors.XtraMessageBox.Show(ex.Message, "Error Saving Invoice", MessageBoxButtons.OK, MessageBoxIcon.Error);
                 }
 
                 Cursor = Cursors.Default;
