@@ -105,8 +105,10 @@ namespace APForms.Forms
             {
                 // The payment dialog is modal and shares this form's _invoiceEntry, so changes
                 // made in it affect this form's invoice object directly.
-                frmAPMakePayment f = new frmAPMakePayment(_invoiceEntry);
-                f.ShowDialog();
+                using (frmAPMakePayment f = new frmAPMakePayment(_invoiceEntry))
+                {
+                    f.ShowDialog();
+                }
             }
             catch (Exception ex)
             {
@@ -153,19 +155,21 @@ namespace APForms.Forms
                     // and the recursion stops after one level.
                     if (!bOverrideValidation)
                     {
-                        frmValidationOverride frmvo = new frmValidationOverride(pvEx.ErrorCodes.ToArray(), _invoiceEntry.APConn.RoleProperties);
-                        if (frmvo.ShowDialog() == DialogResult.Yes)
+                        using (frmValidationOverride frmvo = new frmValidationOverride(pvEx.ErrorCodes.ToArray(), _invoiceEntry.APConn.RoleProperties))
                         {
-                            // On a successful retry, the exception from the first attempt is not
-                            // rethrown. The caller sees a normal return.
-                            this.PostPayment(true);
-                        }
-                        else
-                        {
-                            // Declining the override rethrows the PaymentValidationException.
-                            // rbtnMakeAPayment_ItemClick swallows it, so the status label and
-                            // control lock are then skipped.
-                            throw;
+                            if (frmvo.ShowDialog() == DialogResult.Yes)
+                            {
+                                // On a successful retry, the exception from the first attempt is not
+                                // rethrown. The caller sees a normal return.
+                                this.PostPayment(true);
+                            }
+                            else
+                            {
+                                // Declining the override rethrows the PaymentValidationException.
+                                // rbtnMakeAPayment_ItemClick swallows it, so the status label and
+                                // control lock are then skipped.
+                                throw;
+                            }
                         }
                     }
                     else
