@@ -47,7 +47,7 @@ namespace APForms.Forms
 					break;
 			}
 
-			if (focusItem != null) {focusItem.ViewInfo.OwnerILayoutControl.FocusHelper.PlaceItemIntoView(lcgMain);}
+			if (focusItem != null) {focusItem.ViewInfo.OwnerILayoutControl.FocusHelper.PlaceItemIntoView(focusItem);}
 
 			try
 			{
@@ -73,8 +73,10 @@ namespace APForms.Forms
 		}
 		private void rbtnInvoiceLog_ItemClick(object sender, ItemClickEventArgs e)
 		{
-            var frm = new frmAPInvoiceLog(_invoiceEntry);
-			frm.ShowDialog();
+            using (var frm = new frmAPInvoiceLog(_invoiceEntry))
+			{
+				frm.ShowDialog();
+			}
 		}
 		#endregion log
 
