@@ -316,6 +316,7 @@ namespace APForms.Forms
                             ucInfo.ShowOrHideCodes();
                         }
                     }
+                    frmOptions.Dispose();
                 }
             }
             catch (Exception exception)
@@ -377,6 +378,7 @@ namespace APForms.Forms
                         ucLineItems.EnterAsTabKey = _FormSettings.InvoiceOptions.EnterKeyAsTab;
                         ucInvoiceWorkflowContainer.EnterAsTabKey = _FormSettings.InvoiceOptions.EnterKeyAsTab;
                     }
+                    frmOptions.Dispose();
                 }
             }
             catch (Exception exception)
