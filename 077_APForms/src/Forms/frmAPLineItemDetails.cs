@@ -88,13 +88,13 @@ namespace APForms.Forms
             try
             {
                 // This reads the grid value, so a sign set by the credit checkbox is kept. If
-                // parsing throws, the fallback casts the edit value to int, which discards any
-                // fraction.
+                // parsing throws, the fallback uses the edit value if it is a decimal and
+                // otherwise keeps the current amount.
                 _LineItem.Amount = decimal.Parse(txtExtendedPrice.EditValue.ToString());
             }
             catch
             {
-                _LineItem.Amount = (int)txtExtendedPrice.EditValue;
+                _LineItem.Amount = txtExtendedPrice.EditValue as decimal? ?? _LineItem.Amount;
             }
 
             this.DialogResult = DialogResult.OK;
