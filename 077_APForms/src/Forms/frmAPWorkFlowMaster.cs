@@ -113,8 +113,9 @@ namespace APForms.Forms
                         return;
                 }
                 // The clone is edited from here on, so the listed process keeps its own IDs.
-                // ProcessID 0 and StageID 0 let the save treat the copy and its stages as new rows
-                // rather than overwrite the source.
+                // ProcessID 0, StageID 0 and the parameter and option IDs 0 let the save treat the
+                // copy, its stages, parameters and options as new rows rather than overwrite the
+                // source.
                 processToEmulate = (Abstracts.AP.APWorkFlowProcessAbs)processToEmulate.Clone();
                 processToEmulate.ProcessID = 0;
                 processToEmulate.DisplayName = "New Process";
@@ -123,8 +124,13 @@ namespace APForms.Forms
                     foreach(var item in processToEmulate.Stages)
                     {
                         item.StageID = 0;
+                        if (item.Parameters != null)
+                            foreach (var param in item.Parameters)
+                                param.ParameterID = 0;
                     }
                 }
+                if (processToEmulate.Options != null)
+                    processToEmulate.Options.ID = 0;
             }
             else
             {
@@ -246,10 +252,8 @@ namespace APForms.Forms
                         foreach (var param in stage.Parameters)
                         {
                             int iNewID = 0;
-                            // ParameterID is reset to 0 before every save, so each parameter is
-                            // sent as a new row, never as an update of an existing one. The ID
-                            // returned is then stored back on it.
-                            param.ParameterID = 0;
+                            // A parameter with ParameterID 0 is sent as a new row; others update
+                            // their existing row. The ID returned is then stored back on it.
                             param.StageID = stage.StageID;
                             if (!funcSave.SaveAdvancedSetup(param.ParameterID, param.StageID, 0, param.ThresholdAmount, param.AccountID, param.IsDeleted, ref iNewID, ref sMsg))
                             {
@@ -278,9 +282,8 @@ namespace APForms.Forms
             if (proc.Options != null)
             {
                 int iNewID = 0;
-                // Options.ID is likewise reset to 0, so the options are always saved as a new
-                // record for this process, even when they were loaded from an existing one.
-                proc.Options.ID = 0;
+                // Options with ID 0 are saved as a new record for this process; options loaded
+                // from an existing record update it.
                 if(!funcSave.SaveAdditionalOptions(proc.Options.ID, proc.ProcessID, proc.Options, false, ref iNewID, ref sMsg))
                 {
                     DevExpress.XtraEditors.XtraMessageBox.Show(sMsg, "Error", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error);
