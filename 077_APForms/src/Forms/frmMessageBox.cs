@@ -26,10 +26,15 @@ namespace APForms.Forms
         private NotifyIcon notifyIcon1;
 
         /// <summary>
-        /// Static, so every box shares one value for the life of the process. It stays false until
-        /// some box's checkbox is toggled.
+        /// Static, so every box shares one value for the life of the process. It stays true until
+        /// some box's checkbox is checked.
         /// </summary>
         public static bool ContinuePrompting { get; private set; }
+
+        static frmMessageBox()
+        {
+            ContinuePrompting = true;
+        }
         
 
 
@@ -64,13 +69,15 @@ namespace APForms.Forms
         {
             // CenterScreen is set here because the designer leaves the start position at its
             // default.
-            var fMessageBox = new frmMessageBox(sTitle, sMessage, sYesButtonText, sNoButtonText, sCancelButtonText)
+            using (var fMessageBox = new frmMessageBox(sTitle, sMessage, sYesButtonText, sNoButtonText, sCancelButtonText)
             {
                 StartPosition = FormStartPosition.CenterScreen
-            };
-            // Each button sets its own DialogResult, which closes the box and becomes this return
-            // value.
-            return fMessageBox.ShowDialog();
+            })
+            {
+                // Each button sets its own DialogResult, which closes the box and becomes this return
+                // value.
+                return fMessageBox.ShowDialog();
+            }
         }
 
         private void chkDontShowAgain_CheckedChanged(object sender, EventArgs e)
