@@ -105,6 +105,7 @@ namespace APForms.Forms
             // the items that are already loaded, and it throws if nothing has been selected yet.
             var f = new frmRecurringInvoiceLineItems(SelectedRecurrence().LineItems.ToArray());
             f.ShowDialog();
+            f.Dispose();
         }
 
         private void menuItemViewLineItems_Click(object sender, EventArgs e)
@@ -140,6 +141,7 @@ namespace APForms.Forms
 
             var f = new frmRecurringInvoiceLineItems(SelectedRecurrence().LineItems.ToArray());
             f.ShowDialog();
+            f.Dispose();
         }
 
         private void LoadLineItems(RecurrenceABS rec)
