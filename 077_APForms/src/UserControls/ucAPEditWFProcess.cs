@@ -335,7 +335,7 @@ namespace APForms.UserControls
                         var removeableItem = dataSourceItem;
 
                         orderBox.Remove(dataSourceItem);
-                        orderBox.Insert(newListIndex, removeableItem);
+                        orderBox.Insert(targetIndex < indexes[0] ? newListIndex + i : newListIndex, removeableItem);
                     }
                     break;
                 case DevExpress.Utils.DragDrop.InsertType.Before:
@@ -380,7 +380,7 @@ namespace APForms.UserControls
                if (e.Info.ImageIndex < 0) return;
                var list = e.Info.ImageCollection as DevExpress.Utils.ImageCollection;
                var image = list.Images[e.Info.ImageIndex];
-               e.Cache.Paint.DrawImage(e.Cache, list, 9, new Rectangle(e.Bounds.X + 20, e.Bounds.Y + 6, image.Width, image.Height), true);
+               e.Cache.Paint.DrawImage(e.Cache, list, e.Info.ImageIndex, new Rectangle(e.Bounds.X + 20, e.Bounds.Y + 6, image.Width, image.Height), true);
            }
       );
         }
