@@ -80,6 +80,7 @@ namespace APForms.UserControls
             // Suppresses SomethingChanged while the checkboxes are set from the settings object,
             // so loading never looks like a user edit. Reset in finally so a failed load cannot
             // leave change reporting switched off.
+            _userID = iUserID;
             _IsLoading = true;
             try
             {
@@ -98,8 +99,7 @@ namespace APForms.UserControls
             catch (Exception ex)
             {
                 ErrorReporting.Functions errorReport = new ErrorReporting.Functions();
-                // _userID is never assigned in this class, so the error is always logged with user
-                // 0.
+                // The error is logged against the user id passed to LoadForm.
                 errorReport.LogError(AlmeVo.Enums.ObjectTypes.Other, 0, ex.ToString(), ex.StackTrace, "LoadProcessStageFromStageID", _userID);
                 DevExpress.XtraEditors.XtraMessageBox.Show("Error occurred while loading the form data.", "Error", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error);
             }
@@ -115,7 +115,7 @@ namespace APForms.UserControls
         /// </summary>
         private void cbShared_CheckedChanged(object sender, EventArgs e)
         {
-            if (!_IsLoading)
+            if (!_IsLoading && SomethingChanged != null)
                 SomethingChanged();
         }
     }
