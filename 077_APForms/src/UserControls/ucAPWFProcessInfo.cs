@@ -177,14 +177,16 @@ namespace APForms.UserControls
         }
         private void btnEdit_Click(object sender, EventArgs e)
         {
-            frmAPEditWFProcess frm = new frmAPEditWFProcess(_Process, UserID);
-            if (frm.ShowDialog() == DialogResult.OK)
+            using (frmAPEditWFProcess frm = new frmAPEditWFProcess(_Process, UserID))
             {
-                if (frm.Process != null)
+                if (frm.ShowDialog() == DialogResult.OK)
                 {
-                    // Only reported when the dialog returns OK with a process. The panel's own
-                    // Process is not replaced here, so the host decides what to do with it.
-                    EditProcess(frm.Process);
+                    if (frm.Process != null)
+                    {
+                        // Only reported when the dialog returns OK with a process. The panel's own
+                        // Process is not replaced here, so the host decides what to do with it.
+                        EditProcess(frm.Process);
+                    }
                 }
             }
         }
