@@ -318,8 +318,8 @@ namespace APForms.UserControls
 
                 _homeownerRefund = oInvoice.Refund;
 
-                // Left true if an exception is thrown above, since neither catch resets it;
-                // ValidateControls will then stop clearing dependent fields.
+                // Both catches also reset this, so ValidateControls keeps clearing dependent
+                // fields after a failed load.
                 _IsLoading = false;
 
                 return (true);
@@ -328,6 +328,7 @@ namespace APForms.UserControls
             {
                 ErrorReporting.Functions ef = new ErrorReporting.Functions();
                 ef.LogError(ee, "SelectControlValues", UserID);
+                _IsLoading = false;
                 erMsg = ee.Message;
                 return false;
             }
@@ -335,6 +336,7 @@ namespace APForms.UserControls
             {
                 ErrorReporting.Functions ef = new ErrorReporting.Functions();
                 ef.LogError(AlmeVo.Enums.ObjectTypes.None, 0, ee.ToString(), ee.StackTrace, "SelectControlValues", UserID);
+                _IsLoading = false;
                 erMsg = "Error loading existing invoice information.";
                 return false;
             }
@@ -547,11 +549,11 @@ namespace APForms.UserControls
 		{
 			try
 			{
-				// With no details given, an empty details object is built but not kept, so the
-				// current details stay as they were.
+				// With no details given, the current details are reset to an empty details
+				// object.
 				if (oInvoiceDetails == null)
 				{
-					GetEmptyDetails();
+					APInvoiceDetails = GetEmptyDetails();
 					return;
 				}
 
@@ -580,7 +582,7 @@ namespace APForms.UserControls
 			cbPayeeTypes.ReadOnly = bReadOnly;
 
 			//if it's a homeowner restitution, force a custom behavior for the payee type: field is greyed out & set as "Owner"
-			cbPayeeTypes.ReadOnly = _homeownerRefund;
+			cbPayeeTypes.ReadOnly = bReadOnly || _homeownerRefund;
 
 			//if it's a homeowner restitution, then disable both the payee name and payee code fields, otherwise, set it to the default readonly behavior
 			if (_homeownerRefund == true)
