@@ -101,8 +101,7 @@ public partial class ucInvoiceInfo : DevExpress.XtraEditors.XtraUserControl, APU
     /// <summary>
     /// Adds or removes the Central Disbursement entry in _PaymentTypes so the list matches the
     /// selected client. This only runs when the management company allows central disbursing.
-    /// GetSelectedClient is dereferenced without a null check, so a missing client lands in the
-    /// catch block and shows the error box.
+    /// With no client selected, central disbursing is treated as not allowed.
     /// </summary>
     private void FilterPaymentMethods()
     {
@@ -116,7 +115,7 @@ public partial class ucInvoiceInfo : DevExpress.XtraEditors.XtraUserControl, APU
             var client = GetSelectedClient();
             // ProviderInvoice clients never get central disbursing, whatever their own
             // EnableCentralDisbursing flag says.
-            if (client.MainModule == AlmeVo.Enums.CaliberMainModules.ProviderInvoice)
+            if ((client is null) || (client.MainModule == AlmeVo.Enums.CaliberMainModules.ProviderInvoice))
             { enableCD = false; }
             else
             {
