@@ -64,6 +64,7 @@ namespace APForms.UserControls
         private List<RepositoryItemLookUpEdit> _comboBoxesToUpdateAfterThreading = new List<RepositoryItemLookUpEdit>();
 
         PopupContainerControl _BudgetInfoControl = new PopupContainerControl();
+        private static readonly Font _footerFont = new Font("Tahoma", (float)11.5);
         #endregion
 
         #region Properties
@@ -93,7 +94,7 @@ namespace APForms.UserControls
                 if (!_firstClient)
                 {
                     _firstClient = value;
-                    ValidateControls(_firstClient);
+                    ValidateControls(_firstClient && !_readOnly);
                 }
             }
         }
@@ -384,9 +385,9 @@ namespace APForms.UserControls
             newLineItem.CostCenter = _costCenters.Find(cc => cc.CostCenterID == newLineItem.CostCenterID);
             newLineItem.ExpenseGLAccount = _accounts.Find(a => a.AccountID == newLineItem.ExpenseGLAccount.AccountID);
             _cloneInvoice.LineItems.Add(newLineItem);
-            // The new row is last among the visible rows, so the visible count minus one is its
-            // position. For example, 3 visible rows plus the new one gives 4 - 1 = 3.
-            UpdateVisible(_cloneInvoice.LineItems.Where(i => i.IsDeleted == false).Count() - 1);
+            // The new row is last in the list, so the list count minus one is its data source
+            // index. For example, 3 rows plus the new one gives 4 - 1 = 3.
+            UpdateVisible(_cloneInvoice.LineItems.Count - 1);
 
             OnLineItemAdded(EventArgs.Empty);
             CallEditMade();
@@ -531,7 +532,8 @@ namespace APForms.UserControls
                         _invoiceEntry.LoadPaymentsForInvoice();
                     }
 
-                    dtReclass = _invoiceEntry.Payments[0].PaymentDate;
+                    if (_invoiceEntry.Payments.Count > 0)
+                        dtReclass = _invoiceEntry.Payments[0].PaymentDate;
                 }
             }
 
@@ -1051,7 +1053,7 @@ namespace APForms.UserControls
 
         private void gvMain_CustomDrawFooterCell(object sender, FooterCellCustomDrawEventArgs e)
         {
-            e.Appearance.Font = new Font("Tahoma", (float)11.5);
+            e.Appearance.Font = _footerFont;
         }
         #endregion
 
