@@ -330,10 +330,25 @@ namespace APForms.UserControls
 
         private void GenerateStageControls(APWorkFlowProcessAbs oProcess)
         {
+            List<Control> lOldControls = this.pnlSteps.Controls.Cast<Control>().ToList();
             this.pnlSteps.Controls.Clear();
+            foreach (Control oOldControl in lOldControls)
+            {
+                if (oOldControl is ucWorkFlowItem)
+                {
+                    ((ucWorkFlowItem)oOldControl).StageChanged -= OnStageItemChanged;
+                    ((ucWorkFlowItem)oOldControl).ReadyToPayChecked -= ReadyToPayChecked;
+                    // A step's own StageChanged can lead here, so it is disposed once its handler
+                    // has returned.
+                    if (IsHandleCreated)
+                        BeginInvoke(new Action(oOldControl.Dispose));
+                    else
+                        oOldControl.Dispose();
+                }
+            }
 
             //remove PostToGLStage if accounting basis is not Accrual.
-            if (oProcess.Stages.Any(s => s.Type == WorkFlowTypes.PostToGL) && _client.AccountingBasis != AccountingBasis.Accrual)
+            if (oProcess.Stages.Any(s => s.Type == WorkFlowTypes.PostToGL) && _client != null && _client.AccountingBasis != AccountingBasis.Accrual)
                 oProcess.Stages.RemoveAll(s => s.Type == WorkFlowTypes.PostToGL);
 
             // The layout uses a 3-pixel margin with items 44 pixels high, placed 47 pixels apart.
