@@ -112,9 +112,8 @@ namespace APForms.UserControls
 
         public bool IsStageComplete()
         {
-            // Any unreversed override in the action list completes the stage, whichever stage it
-            // belongs to.
-            if (Stage.Overridden || Actions.Any(a => a.ActionType == WorkFlowActionTypes.Override && !a.Reversed))
+            // An unreversed override for this stage completes the stage.
+            if (Stage.Overridden || Actions.Any(a => a.StageID == Stage.StageID && a.ActionType == WorkFlowActionTypes.Override && !a.Reversed))
                 return true;
 
             // With no approvals required, one net or pending action is enough. Otherwise net plus
@@ -129,11 +128,10 @@ namespace APForms.UserControls
         private bool IsStageIncomplete()
         {
             // A stage counts as incomplete only when the last recorded uncheck comes after the
-            // last check. An uncheck at index 0 is ignored because the test needs an index greater
-            // than 0. An empty history returns false.
+            // last check. An uncheck at index 0 counts as well. An empty history returns false.
             int iIndexOfFalse = checkHistory.LastIndexOf(false);
             int iIndexOfTrue = checkHistory.LastIndexOf(true);
-            if (iIndexOfFalse > 0 && iIndexOfFalse > iIndexOfTrue)
+            if (iIndexOfFalse >= 0 && iIndexOfFalse > iIndexOfTrue)
             {
                 return true;
             }
@@ -176,8 +174,8 @@ namespace APForms.UserControls
                         {
                             // The count includes pending actions that have not been saved yet. For
                             // example, 1 approval plus 1 pending with ActionCount 3 shows "(2 of
-                            // 3)" and the cancel icon. The apply icon appears only on an exact
-                            // match.
+                            // 3)" and the cancel icon. The apply icon appears once the count
+                            // reaches ActionCount.
                             int iApprovals = Actions.Approvals(Stage.StageID).Count() + Stage.PendingActions.Count;
                             int iActionCount = Stage.ActionCount;
                             if (iActionCount <= 0) iActionCount = 1;
@@ -188,7 +186,7 @@ namespace APForms.UserControls
                                 + Stage.ActionCount.ToString()
                                 + ")";
 
-                            if (iApprovals == iActionCount)
+                            if (iApprovals >= iActionCount)
                             {
                                 lblXofY.ImageOptions.Image = DevExpress.Images.ImageResourceCache.Default.GetImage("images/actions/apply_16x16.png");
                                 lblXofY.ImageOptions.Alignment = ContentAlignment.TopLeft;
@@ -384,6 +382,7 @@ namespace APForms.UserControls
                 a.ActionAdded -= this.OnActionApproved;
                 a.ActionReversed -= OnActionReversed;
                 a.ApprovalOverride -= ApprovalOverride;
+                a.Dispose();
             }
         }
 
@@ -634,9 +633,9 @@ namespace APForms.UserControls
                 Actions.Find(a => a.ActionID == iActionID).IsTaken = false;
             }
 
-            // Overridden is recomputed from every action in the list, not only those for this
-            // stage. Any unreversed override anywhere keeps it true.
-            Stage.Overridden = Actions.Any(a => a.ActionType == WorkFlowActionTypes.Override && !a.Reversed);
+            // Overridden is recomputed from the actions for this stage. Any unreversed override
+            // for this stage keeps it true.
+            Stage.Overridden = Actions.Any(a => a.StageID == Stage.StageID && a.ActionType == WorkFlowActionTypes.Override && !a.Reversed);
         }
 
         private void Approve()
