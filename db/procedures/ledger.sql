@@ -881,7 +881,7 @@ $$;
 -- McbMasterClientDefaults.Save: inserts (ID 0) or updates the import definition's billing defaults; the id
 -- comes back in NewID.
 CREATE OR REPLACE FUNCTION MCB_SaveImportClientDefaults(ImportClientDefaultId integer, ImportDefinitionID integer, BillingTypeID integer,
-  PostingCodeID integer, CostCenterID integer, Floor integer, TAcctID integer, UserID integer, OUT NewID integer)
+  PostingCodeID integer, CostCenterID integer, Floor numeric, TAcctID integer, UserID integer, OUT NewID integer)
 LANGUAGE plpgsql AS $$
 BEGIN
   IF coalesce($1, 0) > 0 THEN

@@ -100,7 +100,7 @@ namespace MCBClasses.BillingImport
                     BuildParam.BuildParam(OleDbType.Integer, BillingTypeId, "@BillingTypeID"),
                     BuildParam.BuildParam(OleDbType.Integer, PostingCodeId, "@PostingCodeID"),
                     BuildParam.BuildParam(OleDbType.Integer, CorporateCostCenterId, "@CostCenterID"),
-                    BuildParam.BuildParam(OleDbType.Integer, Floor, "@Floor"),
+                    BuildParam.BuildParam(OleDbType.Decimal, Floor, "@Floor"),
                     BuildParam.BuildParam(OleDbType.Integer, TransactionAccountId, "@TAcctID"),
                     BuildParam.BuildParam(OleDbType.Integer, _userId, "@UserID"),
                     BuildParam.BuildParam(OleDbType.Integer, newId, "@NewID", ParameterDirection.Output)
