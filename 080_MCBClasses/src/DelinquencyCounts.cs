@@ -30,13 +30,13 @@ namespace MCBClasses
 
         public void SetPercentage()
         {
-            // When DelinquentCount is 0 the division throws, and the catch below reports 0
+            // When OwnerCount is 0 the division throws, and the catch below reports 0
             // percent.
             try
             {
-                // OwnerCount / DelinquentCount is integer division, so the fraction is dropped
-                // before the cast to decimal.
-                DelinquentPercent = (decimal)(OwnerCount / DelinquentCount) / 100;
+                // DelinquentCount is cast to decimal before dividing, so the fraction is kept
+                // before scaling to a percentage.
+                DelinquentPercent = (decimal)DelinquentCount / OwnerCount * 100;
             }
             catch (Exception)
             {
