@@ -260,9 +260,10 @@ namespace MCBClasses
             var ars = new List<ARTransaction>();
             var sError = "";
 
-            // A failed load returns silently, with no message to the user.
+            // A failed load shows the error to the user and returns.
             if (!_localDT.ExecuteSPFill(storedProcedure, ref dbparams, "AR", ref ds, ref sError))
             {
+                MessageBox.Show(sError, "Caliber", MessageBoxButtons.OK, MessageBoxIcon.Warning);
                 return;
             }
 
