@@ -98,8 +98,8 @@ namespace MCBClasses.MCBTransactions
                 throw new DataException(ermsg);
             }
 
-            // When no row is returned the model stays null, and LoadInvoicePayments will then fail
-            // on Payments.
+            // When no row is returned the model stays null, and LoadInvoicePayments then loads no
+            // payments.
             if (ds.Tables["Inv"].Rows.Count > 0)
             {
                 DataRow dr = ds.Tables["Inv"].Rows[0];
@@ -122,6 +122,11 @@ namespace MCBClasses.MCBTransactions
             if (_invoiceModel == null)
             {
                 LoadInvoice(connectionString, webServiceUrl, connectionType, userId);
+            }
+
+            if (_invoiceModel == null)
+            {
+                return;
             }
 
             // Clears first so that calling this again does not duplicate payments. Voided payments
