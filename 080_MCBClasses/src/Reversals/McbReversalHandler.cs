@@ -102,8 +102,11 @@ namespace MCBClasses.Reversals
             McbInvoiceReversal mcbInvoiceReversal = Invoices.Values.FirstOrDefault(invoice => invoice.ARTransactionIds.Contains(aRTransaction.ID)) ?? new McbInvoiceReversal();
             if (mcbInvoiceReversal.Invoice.InvoiceID > 0 && !mcbInvoiceReversal.Invoice.Voided)
             {
-                mcbInvoiceReversal.Invoice.Void(pd, reason, ref errMsg);
-                // The local flag is set even if Void reports failure, so a second call skips this
+                if (!mcbInvoiceReversal.Invoice.Void(pd, reason, ref errMsg))
+                {
+                    throw new DataException(errMsg);
+                }
+                // The local flag is set only after Void succeeds, so a second call skips this
                 // invoice.
                 mcbInvoiceReversal.Invoice.Voided = true;
             }
