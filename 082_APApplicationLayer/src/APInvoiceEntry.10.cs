@@ -55,7 +55,7 @@ namespace APApplicationLayer
                 // The first invoice stands for the whole group here. This is valid only because of
                 // the shared payment type check above.
                 p.PaymentType = oInvoices.FirstOrDefault().InvoiceDetails.PaymentType;
-                p.PaymentGLAccount = oInvoices.FirstOrDefault().InvoiceDetails.PaymentGLAccount;
+                p.PaymentGLAccount = oPaymentAccount ?? oInvoices.FirstOrDefault().InvoiceDetails.PaymentGLAccount;
 
 
                 // The payment cost center stays as the empty payment's default unless one is
@@ -449,6 +449,7 @@ namespace APApplicationLayer
                 oPayment.Payee = oInvoice.InvoiceDetails.Payee;
                 oPayment.APAccount = oClient.APAccount;
                 oPayment.APBasis = oClient.AccountingBasis;
+                oPayment.PaymentType = oInvoice.InvoiceDetails.PaymentType;
                 // A posting date of today or later is kept. An earlier one becomes the current
                 // time, and the time part is not dropped.
                 if(oInvoice.InvoiceDates.PostingDate >= DateTime.Today)
