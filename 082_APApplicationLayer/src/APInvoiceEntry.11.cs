@@ -149,7 +149,7 @@ namespace APApplicationLayer
                     // caller knows it is not a clean rollback.
                     PostToGL(oTransaction);
                 }
-                catch (GLException ex)
+                catch (Exception ex)
                 {
                     throw new Exception("Error posting to GL occurred after the payment and payment applications were posted.", ex);
                 }
