@@ -79,7 +79,7 @@ List<APInvoiceGenericStatusAbs> oReturn = new List<APInvoiceGenericStatusAbs>();
 
             oReturn.Add(CreateStatusObj(APEnums.APStatus.ProcessStarted, new DateTime(2000, 1, 1), IsThisActionTrue(oInvoice, APEnums.WorkFlowActionTypes.ProcessStarted, APEnums.WorkFlowActionTypes.ReverseProcessStarted)));
 
-            if (oInvoice.InvoiceDetails.Status.OnHold) oReturn.Add(CreateStatusObj(APEnums.APStatus.HalfHold, oInvoice.InvoiceDetails.Status.OnHoldDate, false));
+            if (oInvoice.InvoiceDetails.Status.OnHold) oReturn.Add(CreateStatusObj(APEnums.APStatus.HalfHold, oInvoice.InvoiceDetails.Status.OnHoldDate, true));
             else oReturn.Add(CreateStatusObj(APEnums.APStatus.HalfHold, new DateTime(2000, 1, 1), false));
 
             oReturn.Add(CreateStatusObj(APEnums.APStatus.AwaitingApproval, new DateTime(2000, 1, 1), IsThisActionTrue(oInvoice, APEnums.WorkFlowActionTypes.GrantedPermissionToRouteButPermissionIsStillRequired, APEnums.WorkFlowActionTypes.ReverseGrantedPermission)));
@@ -97,7 +97,7 @@ List<APInvoiceGenericStatusAbs> oReturn = new List<APInvoiceGenericStatusAbs>();
 
             oReturn.Add(CreateStatusObj(APEnums.APStatus.Denied, new DateTime(2000, 1, 1), IsThisActionTrue(oInvoice, APEnums.WorkFlowActionTypes.Denied, APEnums.WorkFlowActionTypes.ReverseDenied)));
 
-            if (oInvoice.InvoiceDetails.Status.Rejected) oReturn.Add(CreateStatusObj(APEnums.APStatus.Rejected, oInvoice.InvoiceDetails.Status.RejectedDate, false));
+            if (oInvoice.InvoiceDetails.Status.Rejected) oReturn.Add(CreateStatusObj(APEnums.APStatus.Rejected, oInvoice.InvoiceDetails.Status.RejectedDate, true));
             else oReturn.Add(CreateStatusObj(APEnums.APStatus.Rejected, new DateTime(2000, 1, 1), false));
 
             // A voided invoice carries its VoidDate. All non-dated statuses use the no-date value.
