@@ -253,8 +253,8 @@ namespace APApplicationLayer
             {
                 var apLoadFunc = new APFunctions.LoadFunctionsBusiness(APConn);
                 // The number is taken for the current local date and time. If the lookup throws,
-                // an empty string comes back instead of the exception, so callers must handle "".
-                string sReturn; try { sReturn = apLoadFunc.GetInvoiceNumber(iClientID, DateTime.Now); } catch { sReturn = ""; }
+                // an empty string comes back instead of the exception, once it is logged, so callers must handle "".
+                string sReturn; try { sReturn = apLoadFunc.GetInvoiceNumber(iClientID, DateTime.Now); } catch (Exception exLookup) { MethodTimeLogger.Fault(MethodInfo.GetCurrentMethod(), exLookup); sReturn = ""; }
                 return sReturn;
             }
             catch (Exception ex)
