@@ -108,8 +108,8 @@ namespace APApplicationLayer
 				}
 
 				Invoice.InvoiceDetails.Amount = currentInvoieAmount;
-				// RemainingBalance is seeded only for a new invoice. On later saves it is not set
-				// here.
+				// RemainingBalance is seeded only for a new invoice. It is set from the applied
+				// payments further below.
 				if (wasNew)
 				{
 					Invoice.InvoiceDetails.RemainingBalance = currentInvoieAmount;
@@ -379,7 +379,7 @@ namespace APApplicationLayer
 							t.InvoiceID = Invoice.InvoiceID;
 							Invoice.InvoiceDetails.Status.APPosted = false;
 							// Unposting clears the GL link and resets the posting date on each
-							// non-deleted line. Any failure of these line saves is ignored.
+							// non-deleted line. A failure of these line saves stops the save.
 							if (action.ActionType == WorkFlowActionTypes.StageUnposted)
 							{//reset some items
 								foreach (var lineItem in Invoice.LineItems)
@@ -392,7 +392,13 @@ namespace APApplicationLayer
 										lineItem.PostingDate = DateTime.Parse("1899-12-30 00:00:00.000");
 										int thisId = 0;
 										string thisMessage = "";
-										handling.SaveInvoiceLineItem(lineItem, ref thisId, ref thisMessage);
+										if (!handling.SaveInvoiceLineItem(lineItem, ref thisId, ref thisMessage))
+										{
+											helper.SomethingWrong = true;
+											helper.FunctionName = "";
+											helper.Message = thisMessage;
+											return;
+										}
 									}
 								}
 								Invoice.InvoiceDetails.Status.APPostingDate = DateTime.Parse("1899-12-30 00:00:00.000");
@@ -526,8 +532,9 @@ namespace APApplicationLayer
 						}
 					}
 				}
-				// remainingBalance is computed here but not used in the rest of this method.
+				// remainingBalance is computed here and stored with the invoice details.
 				decimal remainingBalance = Invoice.InvoiceDetails.Amount - totalAppliedPayment;
+				Invoice.InvoiceDetails.RemainingBalance = remainingBalance;
 
 				if (!handling.SaveAPInvoiceDetails(Invoice, false, ref message))
 				{
