@@ -414,7 +414,7 @@ namespace APApplicationLayer
                                     // The account is compared only when the current line has an
                                     // ExpenseGLAccount, so clearing the account on a line does not
                                     // by itself force a repost.
-                                    if (ali.ExpenseGLAccount != null && ali.ExpenseGLAccount.AccountID != ali_old.ExpenseGLAccount.AccountID)
+                                    if (ali.ExpenseGLAccount != null && (ali_old.ExpenseGLAccount == null || ali.ExpenseGLAccount.AccountID != ali_old.ExpenseGLAccount.AccountID))
                                     {
                                         bNeed = true;
                                         break;
