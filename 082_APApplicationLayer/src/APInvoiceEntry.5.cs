@@ -320,8 +320,6 @@ namespace APApplicationLayer
                     count += oStage.PendingActions.Count;
                 }
 
-                count = oStage.ActionCount;
-
                 var actionType = oStage.WorkFlowActionType(true);
 
                 // Resubmit replaces the stage's normal action type when the count is above one or
@@ -342,8 +340,9 @@ namespace APApplicationLayer
                     APInvoiceActionABS invoice = APFactory.CreateInvoiceAction(0, oStage, APConn.UserID, APConn.DisplayName, actionType, dtActionDate);
                     return invoice;
                 }
-                catch
+                catch (Exception ex)
                 {
+                    MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex);
                     return null;
                 }
             }
@@ -572,7 +571,7 @@ namespace APApplicationLayer
                 // iFromNow is positive when the new date is in the past. iFromOrig is always its
                 // negative, and iPrev is positive when the new date is earlier than the original.
                 // With a limit of 30 and a new date 40 days before today, iFromNow is 40 and
-                // iFromOrig is -40, so the first and third messages are both appended. With a new
+                // iFromOrig is -40, so only the first message is appended. With a new
                 // date 40 days after today, only the third fires.
                 long iFromNow = (DateTime.Today - dtNewDate).Days;
                 long iFromOrig = (dtNewDate - DateTime.Today).Days;
@@ -602,9 +601,9 @@ namespace APApplicationLayer
                         sb.Append("Please adjust date accordingly.");
                 }
 
-                if (Math.Abs(iFromOrig) > ManagementCompanySettings.PostingLimitDays)
+                if (iFromOrig > ManagementCompanySettings.PostingLimitDays)
                 {
-                    sb.Append("You are attempting to post GL entries to a date that is beyond the specified limit of " + ManagementCompanySettings.PostingLimitDays.ToString() + " days before today.  ");
+                    sb.Append("You are attempting to post GL entries to a date that is beyond the specified limit of " + ManagementCompanySettings.PostingLimitDays.ToString() + " days after today.  ");
                     if (bAdmin)
                         sb.Append("Do you wish to continue posting these entries with a posting date of " + dtNewDate.ToShortDateString() + "?");
                     else

@@ -20,7 +20,7 @@ namespace APApplicationLayer.Tests
         [Theory]
         [InlineData(-100, "")]
         [InlineData(-200, "beyond the specified limit of 180 days from today")]
-        [InlineData(200, "beyond the specified limit of 180 days before today")]
+        [InlineData(200, "beyond the specified limit of 180 days after today")]
         public void PostingDatesFarFromTodayAreWarned(int days, string expected)
         {
             string message = _entry.PostingDateLimitMessage(DateTime.Today, DateTime.Today.AddDays(days), false);
