@@ -411,7 +411,7 @@ namespace APApplicationLayer
 
                         // Accrual posting needs the client's AP account as well as the invoice's
                         // payment account. An ID of 0 again counts as missing.
-                        var apAccount = GetClient(Invoice.ClientID).APAccount;
+                        var apAccount = GetClient(oInvoice.ClientID).APAccount;
                         if (apAccount == null || apAccount.AccountID == 0)
                             lErrors.Add(new ValidationError("AP account is required when posting expenses to the GL.", ValidationErrorSeverity.Critical));
                     }
