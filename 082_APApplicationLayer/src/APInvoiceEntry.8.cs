@@ -368,13 +368,11 @@ namespace APApplicationLayer
                 {
                     foreach (AppliedPaymentAPRecordABS payAp in payment.AppliedPayments)
                     {
-                        // Assumes every applied payment's line item belongs to one of the
-                        // payment's invoices; if no invoice contains it, FirstOrDefault returns
-                        // null and the .LineItems access throws a NullReferenceException, so the
-                        // lineItem null check below only covers the second lookup.
+                        // If no invoice of the payment contains the applied payment's line item,
+                        // lineItem is null and the lineItem null check below covers it.
                         var lineItem = payment.Invoices
                                                 .FirstOrDefault(i => i.LineItems.Any(li => li.LineItemID == payAp.LineItemID))
-                                                .LineItems
+                                                ?.LineItems
                                                 .FirstOrDefault(li2 => li2.LineItemID == payAp.LineItemID);
 
                         var isVendorCredit = false;
