@@ -304,6 +304,11 @@ namespace APApplicationLayer
                         var oErrorHelper = new CreateEmptyClass().GetEmptyErrorHelper();
                         oInvoice = oLoadFunctions.LoadInvoiceByID(iInvoiceID);
 
+                        if (oInvoice == null)
+                        {
+                            throw new Exception(string.Format("Unable to load invoice for ID ({0}).", iInvoiceID));
+                        }
+
                         if (oInvoice.InvoiceDetails.PaymentCostCenter != null &&
                             oInvoice.InvoiceDetails.PaymentCostCenter.CostCenterID != 0)
                         {
@@ -408,8 +413,8 @@ namespace APApplicationLayer
                         }
 
                         // This check comes after oInvoice has already been dereferenced above. If
-                        // LoadInvoiceByID returned null, those earlier lines would already have
-                        // thrown.
+                        // LoadInvoiceByID returned null, the check right after the load would
+                        // already have thrown.
                         if (oInvoice == null)
                         {
                             throw new Exception(string.Format("Unable to load invoice for ID ({0}).", iInvoiceID));
