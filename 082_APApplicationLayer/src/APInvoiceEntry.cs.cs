@@ -64,15 +64,15 @@ namespace APApplicationLayer
                 // A stage skipped by the threshold rule counts as complete.
                 if (oStage.ManuallyDisabled)
                     return true;
-                // This branch and the fall-through below both return false, so a stage that is not
-                // disabled is never reported complete here.
+                // This branch returns false while actions are still missing; otherwise a stage that
+                // is not disabled is reported complete.
                 if (oStage.ActionCount > 0 && oInvoice.Actions.NetActions(oStage.StageID).Count() < oStage.ActionCount)
                 {
                     var any = oInvoice.Actions.NetActions(oStage.StageID)
                         .Any((a) => { return a.ActionType == APEnums.WorkFlowActionTypes.ViewedOnly; });
                     return false; //wait for more actions to take place
                 }
-                return false;
+                return true;
             }
             catch (Exception ex)
             {
@@ -499,8 +499,9 @@ namespace APApplicationLayer
                         throw;
                     }
                 }
-                // Uses the AP closing type only. If the loader returned null, this call throws and
-                // the fault is logged by the outer handler.
+                // Uses the AP closing type only. If the loader returned null, posting is not allowed.
+                if (oClosingSetting == null)
+                    return false;
                 return oClosingSetting.AllowPostingToThisPeriod(
                     ClosingTypes.AP, dtPaymentDate);
             }
