@@ -124,6 +124,14 @@ namespace BinaryClient
                     LogFailure(ex);
                     return false;
                 }
+                catch (Exception ex)
+                {
+                    tcpClient.ReceiveTimeout = oldReceiveTimeout;
+                    tcpClient.SendTimeout = oldSendTimeout;
+                    SslConnectionPool.Return(tcpClient);
+                    LogFailure(ex);
+                    return false;
+                }
             }
         }
         public BinarySerializer.SSOLoginResult SSOLoginDesktop(string token)
@@ -294,7 +302,8 @@ namespace BinaryClient
                 catch (Exception ex)
                 {
                     // Only IOExceptions are retried. Server errors and cast failures are reported
-                    // through erMsg and a false return, with no retry and no CleanPool.
+                    // through erMsg and a false return, with no retry; a server error frame has
+                    // already emptied the pool.
                     erMsg = ex.Message;
                     LogFailure(ex, usrJson);
                     return false;
@@ -2467,6 +2476,7 @@ namespace BinaryClient
                     var message = (string[])response.Content.FromBinaryContent();
                     var exception = new Exception(message[0]);
                     exception.Data["ExternalStackTrace"] = message[1];
+                    SslConnectionPool.CleanPool();
                     throw exception;
                 case BinarySerializer.BinaryContentType.MultipleResult:
                     // GetTokenOutFromContent replaces response.Content, so it has to run before
@@ -2489,10 +2499,9 @@ namespace BinaryClient
                     // reader's start at offset 124.
                     var jsonDataLength = BitConverter.ToInt32(response.Content, 0);
                     var jsonData = Encoding.UTF8.GetString(response.Content, 4, jsonDataLength);
-                    // jsonData.Length counts characters, not bytes, so this offset matches
-                    // jsonDataLength + 4 only while the JSON is pure ASCII; each multi-byte
-                    // character would shift the reader's start.
-                    var dataReader = BinarySerializer.Serializer.DeserializeMultipleResults(response, jsonData.Length + 4);
+                    // The offset is counted in bytes, so multi-byte characters in the JSON do not
+                    // shift the reader's start.
+                    var dataReader = BinarySerializer.Serializer.DeserializeMultipleResults(response, jsonDataLength + 4);
                     return (JsonConvert.DeserializeObject<DataSet>(jsonData), dataReader);
             }
             // Any content type not listed above ends up here as an exception; it is not returned
@@ -2595,6 +2604,7 @@ namespace BinaryClient
                     OnProgressChanged(this, new BinarySerializer.ProgressEventArgs(true, message[0]));
                 var exception = new Exception(message[0]);
                 exception.Data["ExternalStackTrace"] = message[1];
+                SslConnectionPool.CleanPool();
                 throw exception;
             }
             if (!string.IsNullOrEmpty(_outputFile)) File.WriteAllBytes(_outputFile + ".decompress.bin", contentReceived);
