@@ -1,4 +1,5 @@
 using System.Collections.Concurrent;
+using System.Runtime.CompilerServices;
 
 namespace BinaryClient47
 {
@@ -11,6 +12,14 @@ namespace BinaryClient47
         private static ConcurrentBag<SslTcpClient> _pool = new ConcurrentBag<SslTcpClient>();
         private static string _host;
         private static int _port;
+        private static readonly ConditionalWeakTable<SslTcpClient, string> _endpoints = new ConditionalWeakTable<SslTcpClient, string>();
+
+        private static SslTcpClient Create(string host, int port)
+        {
+            var client = new SslTcpClient(host, port);
+            _endpoints.Add(client, host + ":" + port);
+            return client;
+        }
 
         public static void InitializePool(string host, int port, int initialSize)
         {
@@ -25,7 +34,7 @@ namespace BinaryClient47
 
             for (int i = 0; i < initialSize; i++)
             {
-                _pool.Add(new SslTcpClient(host, port));
+                _pool.Add(Create(host, port));
             }
         }
 
@@ -42,7 +51,7 @@ namespace BinaryClient47
         }
         public static SslTcpClient Rent()
         {
-            // A dead client taken here is dropped without Dispose, and a new one is built instead.
+            // A dead client taken here is disposed, and a new one is built instead.
             if (_pool.TryTake(out var client) )
             {
                 if (client != null && client.Connected && client.Stream != null && client.Stream.CanRead && client.Stream.CanWrite)
@@ -51,11 +60,16 @@ namespace BinaryClient47
                 }
                 else
                 {
-                    return new SslTcpClient(_host, _port);
+                    try
+                    {
+                        client?.Dispose();
+                    }
+                    catch { }
+                    return Create(_host, _port);
                 }
             }
             // Nếu chưa có trong pool, tạo mới
-            return new SslTcpClient(_host, _port);
+            return Create(_host, _port);
         }
 
         public static void CleanPool()
@@ -65,7 +79,16 @@ namespace BinaryClient47
 
         public static void Return(SslTcpClient client)
         {
-            // Clients returned after a host change still go into the new pool.
+            // Clients created for a previous host:port are disposed instead of pooled.
+            if (client != null && _endpoints.TryGetValue(client, out var endpoint) && endpoint != _host + ":" + _port)
+            {
+                try
+                {
+                    client.Dispose();
+                }
+                catch { }
+                return;
+            }
             _pool.Add(client);
         }
     }
