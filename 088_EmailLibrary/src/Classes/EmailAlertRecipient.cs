@@ -170,7 +170,7 @@ namespace EmailLibrary.Classes
             for (int i = 0; i < temp.Length; i++)
             {
                 string email = temp[i].Trim();
-                if (!Emails.Contains(email.ToLower()))
+                if (email != "" && !Emails.Contains(email.ToLower()))
                 {
                     Emails.Add(email.ToLower());
 
