@@ -31,16 +31,14 @@ namespace APFunctions
                 FilenameAndPath = _UserSettingsPath + Filename + "_settings.bin";
                 if (System.IO.File.Exists(FilenameAndPath))
                 {
-                    FileStream FileStreamToUse = new FileStream(_UserSettingsPath + Filename + "_settings.bin", FileMode.Open);
-                    DataContractSerializer LocalSerializer = new DataContractSerializer(fSettings.GetType());
+                    using (FileStream FileStreamToUse = new FileStream(_UserSettingsPath + Filename + "_settings.bin", FileMode.Open))
+                    {
+                        DataContractSerializer LocalSerializer = new DataContractSerializer(fSettings.GetType());
 
-                    // Replaces the caller's reference only after a full read; on any failure the
-                    // caller keeps the object it passed in.
-                    fSettings = LocalSerializer.ReadObject(FileStreamToUse);
-                    FileStreamToUse.Flush();
-                    FileStreamToUse.Close();
-                    FileStreamToUse.Dispose();
-                    FileStreamToUse = null;
+                        // Replaces the caller's reference only after a full read; on any failure the
+                        // caller keeps the object it passed in.
+                        fSettings = LocalSerializer.ReadObject(FileStreamToUse);
+                    }
                 }
             }
             catch
@@ -58,16 +56,17 @@ namespace APFunctions
                 {
                     Filename = Filename.Substring(0, Filename.LastIndexOf("+")).Replace("Caliber.", "");
                 }
+                // The settings are serialized before the file is opened, so a failure here leaves
+                // the saved file as it was.
+                DataContractSerializer LocalSerializer = new DataContractSerializer(fSettings.GetType());
+                MemoryStream SerializedSettings = new MemoryStream();
+                LocalSerializer.WriteObject(SerializedSettings, fSettings);
                 // FileMode.Create truncates any existing file. If the folder does not exist, this
                 // throws and nothing is saved.
-                FileStream FileStreamToUse = new FileStream(_UserSettingsPath + Filename + "_settings.bin", FileMode.Create);
-                DataContractSerializer LocalSerializer = new DataContractSerializer(fSettings.GetType());
-
-                LocalSerializer.WriteObject(FileStreamToUse, fSettings);
-                FileStreamToUse.Flush();
-                FileStreamToUse.Close();
-                FileStreamToUse.Dispose();
-                FileStreamToUse = null;
+                using (FileStream FileStreamToUse = new FileStream(_UserSettingsPath + Filename + "_settings.bin", FileMode.Create))
+                {
+                    SerializedSettings.WriteTo(FileStreamToUse);
+                }
             }
             catch
             {
