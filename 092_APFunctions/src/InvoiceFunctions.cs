@@ -199,18 +199,26 @@ namespace APFunctions
                     Abstracts.General.AccountDisplayObjABS acct = null;
 
                     // On accrual basis the client's AP account is used for every line of the
-                    // invoice. Otherwise acct is filled from the first line's expense account and
-                    // then kept for the remaining lines of that invoice.
+                    // invoice. Otherwise acct is set to each line's own expense account.
                     if (invoice.APBasis == AlmeVo.Enums.AccountingBasis.Accrual)
                     {
                         Abstracts.General.ErrorHelperABS err = new Abstracts.General.ErrorHelperABS();
 
-                        acct = loadBusiness.LoadAPInvoiceClients(err).FirstOrDefault(a => a.ClientID == invoice.ClientID).APAccount;
+                        var apClient = loadBusiness.LoadAPInvoiceClients(err)?.FirstOrDefault(a => a.ClientID == invoice.ClientID);
+                        if (err.SomethingWrong)
+                        {
+                            throw new Exception(err.Message);
+                        }
+                        if (apClient == null)
+                        {
+                            throw new Exception("The AP account for the invoice's client could not be loaded.");
+                        }
+                        acct = apClient.APAccount;
                     }
 
                     foreach (var lineItem in invoice.LineItems.Where(li => !li.IsDeleted))
                     {
-                        if (acct == null)
+                        if (acct == null || invoice.APBasis != AlmeVo.Enums.AccountingBasis.Accrual)
                         {
                             acct = lineItem.ExpenseGLAccount;
                         }
@@ -244,15 +252,16 @@ namespace APFunctions
                             }
                         }
 
-                        // On accrual without allocation, lines are merged per account only.
-                        // Otherwise they are merged per account and cost center pair.
+                        // On accrual without allocation, lines on the same side are merged per
+                        // account only. Otherwise they are merged per account and cost center pair.
                         if (oPayment.APBasis == AlmeVo.Enums.AccountingBasis.Accrual && !allocate)
                         {
-                            glItem = entries.FirstOrDefault(gl => gl.Account.Equals(acct));
+                            glItem = entries.FirstOrDefault(gl => gl.Account.Equals(acct) && gl.Debit == !lineItem.VendorCredit);
                         }
                         else {
                             glItem = entries.FirstOrDefault(gl => gl.CostCenterDisplay.Equals(lineItem.CostCenter)
-                                                                            && gl.Account.Equals(acct));
+                                                                            && gl.Account.Equals(acct)
+                                                                            && gl.Debit == !lineItem.VendorCredit);
                         }
 
                         // An applied-payment amount for the line takes precedence over the line's
@@ -875,7 +884,7 @@ namespace APFunctions
                     && sReturn.TrimEnd(' ').Last() != ','
                     && sReturn.TrimEnd(' ').Last() != ';')
                 {
-                    sReturn = sReturn + ",";
+                    sReturn = sReturn.TrimEnd(' ') + ",";
                 }
 
                 // An empty part still adds a space when the text does not already end in one. A
@@ -981,7 +990,7 @@ namespace APFunctions
                 {
                     if(netActions.Any(a => a.ActionType == APEnums.WorkFlowActionTypes.StageComplete))
                     {
-                        return false;
+                        return true;
                     }
                     else
                     {
@@ -991,7 +1000,7 @@ namespace APFunctions
                 }
             }
 
-            return false;
+            return true;
         }
 
         private bool IsWorkflowComplete(Abstracts.AP.APInvoiceAbs oInvoice)
@@ -1045,7 +1054,7 @@ namespace APFunctions
 
                         if (stage.ManuallyDisabled)
                         {
-                            return true;
+                            continue;
                         }
 
                         if (stage.ActionCount > 0)
@@ -1214,7 +1223,7 @@ namespace APFunctions
             }
 
             // Example with a 30-day limit, today 1 Mar and new date 1 Jan: 59 days back exceeds
-            // the limit. A new date more than 30 days in the future is caught by the Math.Abs
+            // the limit. A new date more than 30 days in the future is caught by the future-days
             // check below. The middle check compares the new date with the original date.
             long iDays = (DateTime.Today - dtNewDate).Days;
             long iFutureDays = (dtNewDate - DateTime.Today).Days;
@@ -1252,9 +1261,9 @@ namespace APFunctions
 
             }
 
-            if (Math.Abs(iFutureDays) > detail.PostingLimitDays)
+            if (iFutureDays > detail.PostingLimitDays)
             {
-                sb.Append("You are attempting to post GL entries to a date that is beyond the specified limit of " + detail.PostingLimitDays + " days before today.  ");
+                sb.Append("You are attempting to post GL entries to a date that is beyond the specified limit of " + detail.PostingLimitDays + " days after today.  ");
                 if (bAdmin)
                 {
                     sb.Append("Do you wish to continue posting these entries with a posting date of " + dtNewDate.ToShortDateString() + "?");
@@ -1337,13 +1346,13 @@ namespace APFunctions
 
                 // A line whose expense account has no budget, or a budget of exactly 0, fails the
                 // whole invoice.
-                if (budget == null || budget.BudgetAmount == 0.00M)
-                {
-                    return false;
-                }
-                else if (err.SomethingWrong)
+                if (err.SomethingWrong)
                 {
                     throw new Exception(err.Message);
+                }
+                else if (budget == null || budget.BudgetAmount == 0.00M)
+                {
+                    return false;
                 }
             }
             return true;
@@ -1474,12 +1483,22 @@ namespace APFunctions
 
             Rectangle textBorder = new Rectangle(textPt.X, textPt.Y, (int)textSize.Width, (int)textSize.Height);
 
-            grfx.DrawLine(new Pen(Color.Firebrick, 6), 0, 0, bitm.Width, bitm.Height);
-            grfx.DrawLine(new Pen(Color.Firebrick, 6), bitm.Width, 0, 0, bitm.Height);
+            Pen linePen = new Pen(Color.Firebrick, 6);
+            Pen borderPen = new Pen(Color.Black, 2);
+            SolidBrush fillBrush = new SolidBrush(Color.FromArgb(230, 255, 255, 255));
+
+            grfx.DrawLine(linePen, 0, 0, bitm.Width, bitm.Height);
+            grfx.DrawLine(linePen, bitm.Width, 0, 0, bitm.Height);
             // The nearly opaque white fill keeps the label readable over the crossing lines.
-            grfx.FillRectangle(new SolidBrush(Color.FromArgb(230, 255, 255, 255)), textBorder);
-            grfx.DrawRectangle(new Pen(Color.Black, 2), textBorder);
+            grfx.FillRectangle(fillBrush, textBorder);
+            grfx.DrawRectangle(borderPen, textBorder);
             grfx.DrawString(missingMessage, font, Brushes.Black, textPt);
+
+            linePen.Dispose();
+            borderPen.Dispose();
+            fillBrush.Dispose();
+            font.Dispose();
+            grfx.Dispose();
 
             return bitm;
         }
@@ -1642,7 +1661,7 @@ namespace APFunctions
             //OnHold
             if (oInvoice.InvoiceDetails.Status.OnHold)
             {
-                statuses.Add(CreateStatusObj(APEnums.APStatus.OnHold, oInvoice.InvoiceDetails.Status.OnHoldDate, false));
+                statuses.Add(CreateStatusObj(APEnums.APStatus.OnHold, oInvoice.InvoiceDetails.Status.OnHoldDate, true));
             }
             else
             {
@@ -1704,7 +1723,7 @@ namespace APFunctions
             //Rejected
             if (oInvoice.InvoiceDetails.Status.Rejected)
             {
-                statuses.Add(CreateStatusObj(APEnums.APStatus.Rejected, oInvoice.InvoiceDetails.Status.RejectedDate, false));
+                statuses.Add(CreateStatusObj(APEnums.APStatus.Rejected, oInvoice.InvoiceDetails.Status.RejectedDate, true));
             }
             else
             {
