@@ -1462,13 +1462,13 @@ namespace APFunctions
                     APInvoiceLineItem ili = new APInvoiceLineItem(dr);
 
                     // A line item account ID of 0 means no account, so no lookup is done. When
-                    // there is an ID, a null helper is passed, so errors from the account lookup
-                    // are not reported back.
+                    // there is an ID, errors from the account lookup are reported through the
+                    // helper.
                     if (ili.ExpenseGLAccount != null && ili.ExpenseGLAccount.AccountID != 0)
                     {
                         // The full account list is reloaded for every line item, so the cost grows
                         // with the number of line items.
-                        ili.ExpenseGLAccount = LoadLineItemGLAccounts(null).FirstOrDefault(a => a.AccountID == ili.ExpenseGLAccount.AccountID);
+                        ili.ExpenseGLAccount = LoadLineItemGLAccounts(helper).FirstOrDefault(a => a.AccountID == ili.ExpenseGLAccount.AccountID);
                     }
 
                     if (dr["CostCenterID"] != DBNull.Value)
