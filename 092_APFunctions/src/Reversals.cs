@@ -163,8 +163,11 @@ namespace APFunctions
 		{
 			try
 			{
-				SaveAPInvoice(oInvoice, ref iInvoiceID);
-				return true;
+				if (SaveAPInvoice(oInvoice, ref iInvoiceID))
+				{
+					return true;
+				}
+				sErrMessage = "The invoice could not be saved.";
 			}
 			catch(Exception e)
 			{
@@ -236,7 +239,7 @@ namespace APFunctions
 				// here.
 				if (SaveAPInvoiceDetails(oInvoice, false, ref sErrMsg)
 				&& SaveAPInvoiceDates(iInvoiceID, oInvoice.InvoiceDates, ref sErrMsg)
-				&& SaveInvoiceActions(oInvoice.Actions, ref sErrMsg))
+				&& (oInvoice.Actions == null || SaveInvoiceActions(oInvoice.Actions, ref sErrMsg)))
 				{
 					return true;
 				}
@@ -566,7 +569,7 @@ namespace APFunctions
 				//create vendor credit
 				_SFD.SaveVendorCredit(ref iNewVendorCreditID, oPayment.ClientID, (int)oPayment.Payee.PayeeType, oPayment.Payee.PayeeID, oLineItem.ShortDesc, "",
 									oLineItem.Amount, oLineItem.PostingDate, true, oPayment.PaymentDate, oLineItem.ExpenseGLAccount.AccountID,
-									oPayment.APAccount.AccountID, oLineItem.GLTransactionID, oLineItem.CostCenter.CostCenterID, oLineItem.Is1099Item,
+									oPayment.APAccount.AccountID, oLineItem.GLTransactionID, oLineItem.CostCenter?.CostCenterID ?? 0, oLineItem.Is1099Item,
 									-1, false, _appConn.UserID);
 				//create vendor credit application
 				_SFD.SaveVendorCreditApplication(ref iNewVendorCreditAppID, iNewVendorCreditID, oLineItem.InvoiceID,
