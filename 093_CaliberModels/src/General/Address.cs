@@ -52,6 +52,9 @@ namespace Caliber.Models.General
                 oSBAddress.Append(Zip);
             }
 
+            if (oSBAddress.ToString().EndsWith("\r\n"))
+                oSBAddress.Length -= 2;
+
             // The country goes on its own line only when it is not a United States form
             // (case-insensitive) and something else was printed, so a country alone yields an
             // empty string.
