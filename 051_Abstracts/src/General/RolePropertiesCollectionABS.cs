@@ -7,6 +7,7 @@ namespace Abstracts.General
     /// <summary>
     /// A user's role properties, used to answer permission checks by name.
     /// </summary>
+    [Serializable]
     public abstract class RolePropertiesCollectionABS
     {		
         public int Count
@@ -100,6 +101,7 @@ namespace Abstracts.General
 
     }
 
+    [Serializable]
     public abstract class RolePropertyABS
     {
         public int ID { get; set; }

@@ -5,6 +5,7 @@ namespace Abstracts.General
     /// <summary>
     /// Connection details and role properties for the signed-in user.
     /// </summary>
+    [Serializable]
     public abstract class UserConnectionABS : ICloneable
     {
         public abstract Object Clone();

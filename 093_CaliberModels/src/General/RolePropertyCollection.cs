@@ -1,3 +1,4 @@
+using System;
 using Abstracts.General;
 
 namespace Caliber.Models.General
@@ -5,6 +6,7 @@ namespace Caliber.Models.General
     /// <summary>
     /// Object that represents a collection role property objects and its associated actions
     /// </summary>
+    [Serializable]
     public class RolePropertyCollection : RolePropertiesCollectionABS
     {
     }

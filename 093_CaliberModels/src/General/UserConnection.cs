@@ -8,6 +8,7 @@ namespace Caliber.Models.General
     /// <summary>
     /// Object that represents a user's connection object and its associated actions.
     /// </summary>
+    [Serializable]
     public class UserConnection : UserConnectionABS
     {
 
