@@ -133,7 +133,7 @@ Imports AlmeVo
                 Case "se."
                 Case "sw."
                 Case Else
-                    xStreetName = xDirection & " " & xStreetName
+                    xStreetName = (xDirection & " " & xStreetName).Trim
                     xDirection = ""
             End Select
 
@@ -169,7 +169,7 @@ Imports AlmeVo
                 Case "se."
                 Case "sw."
                 Case Else
-                    yStreetName = yDirection & " " & yStreetName
+                    yStreetName = (yDirection & " " & yStreetName).Trim
                     yDirection = ""
             End Select
 
@@ -330,7 +330,7 @@ Imports AlmeVo
     ''' Keeps mARUnitIds index-aligned with mDelinquencyUnits; value must be a DelinquencyUnitItems.
     ''' </summary>
     Public Function Add(ByVal value As Object) As Integer Implements IList.Add
-        mDelinquencyUnits.Add(value)
+        Add = mDelinquencyUnits.Add(value)
         mARUnitIds.Add(DirectCast(value, DelinquencyUnitItems).UnitAccountID)
     End Function
     Public ReadOnly Property IsFixedSize() As Boolean Implements IList.IsFixedSize
