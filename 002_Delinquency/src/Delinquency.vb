@@ -496,11 +496,11 @@ Public Class Delinquency
                     Dim da As New DelinquencyAction(dr)
                     mActions.Add(da)
                 Next
+                ' SendLetter, SendStatement, IncludeCoupon, OverrideMailMatrix and TemplateID all
+                ' read mActions(0). The order left here decides which action they report on. This
+                ' line runs only when the list was just fetched.
+                mActions.Reverse()
             End If
-            ' SendLetter, SendStatement, IncludeCoupon, OverrideMailMatrix and TemplateID all
-            ' read mActions(0). The order left here decides which action they report on. This
-            ' line runs on every call, including calls where nothing was reloaded.
-            mActions.Reverse()
         Catch ex As Exception
             MethodTimeLogger.Fault(MethodInfo.GetCurrentMethod(), ex)
             Throw
@@ -528,7 +528,10 @@ Public Class Delinquency
             erm = "EXEC LoadNotes " & xNullFunctions.iNull(Enums.ObjectTypes.Delinquency, 1, True) & _
                   ", " & xNullFunctions.iNull(mDelinquencyID, 1, True) & _
                   ", " & xNullFunctions.iNull(Enums.NoteTypes.DelinquencyNote, 1, True)
-            Globals.DT.SelectFill(erm, "N", ds, er)
+            If Globals.DT.SelectFill(erm, "N", ds, er) = False Then
+                MsgBox(er, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                Exit Sub
+            End If
             For Each iRow As System.Data.DataRow In ds.Tables("N").Rows
                 Dim mnts As New CommonClasses.Note(New ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), iRow)
                 mNotes.Add(mnts)
