@@ -26,7 +26,8 @@ Public Class DelinquencyFeePopup
 
             'Autowidth for the longest phrase
             Dim iWidth As Integer = 0
-            Dim g As Graphics = System.Drawing.Graphics.FromImage(New Bitmap(1, 1))
+            Dim bmp As New Bitmap(1, 1)
+            Dim g As Graphics = System.Drawing.Graphics.FromImage(bmp)
 
             Dim fee As PostableDelinquencyFee
             Dim iY As Integer = 2
@@ -39,6 +40,8 @@ Public Class DelinquencyFeePopup
                 mARCheckRects.Add(New Rectangle(2, iY, mChecked.Width, mChecked.Height))
                 iY += mItemHeight
             Next
+            g.Dispose()
+            bmp.Dispose()
             Me.Width = iWidth
         End Set
     End Property
