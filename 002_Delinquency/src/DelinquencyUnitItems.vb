@@ -483,10 +483,10 @@ Public Class DelinquencyUnitItems
                InterestDelinquencyItem.ProcessCBValue Then
                 HasCheckedItems = True
             End If
-            ' mProcessCBValue holds the value from before the checkbox existed. When it is
-            ' False the account box is left as it is here.
+            ' The account box is read from the checkbox itself, and is unchecked here when
+            ' no child is left checked.
             If Not HasCheckedItems AndAlso _
-               (mProcessCBValue AndAlso Not mProcessCB Is Nothing) Then _
+               (Not mProcessCB Is Nothing AndAlso mProcessCB.Checked) Then _
                 mProcessCB.Checked = False
             ' Rebuilding mTemplateIDs is what changes the Send Letter column, which is drawn
             ' from the template count.
@@ -984,8 +984,10 @@ Public Class DelinquencyUnitItems
                 If Not InterestDelinquencyItem Is Nothing Then AddHandler InterestDelinquencyItem.CheckBoxChanged, _
                     New DelinquencyInterestItem.CheckBoxChangedEventHandler(AddressOf ChildCheckboxChanged)
             End If
-            g.FillRectangle(New SolidBrush(BackCol), New Rectangle(1, yStart, mFullRectangle.Width - 19, mFullRectangle.Height))
-            g.DrawRectangle(New Pen(Brushes.Gray, 2), New Rectangle(1, yStart, mFullRectangle.Width - 20, mFullRectangle.Height))
+            Using bgBrush As New SolidBrush(BackCol), borderPen As New Pen(Brushes.Gray, 2)
+                g.FillRectangle(bgBrush, New Rectangle(1, yStart, mFullRectangle.Width - 19, mFullRectangle.Height))
+                g.DrawRectangle(borderPen, New Rectangle(1, yStart, mFullRectangle.Width - 20, mFullRectangle.Height))
+            End Using
             mProcessCB.PaintCheckbox(g)
             WidUsed = 22
             Dim HtUsed As Integer = yStart + 4
@@ -1456,13 +1458,19 @@ Public Class DelinquencyUnitItems
         If mFullRectangle = Rectangle.Empty Then
             Dim np As New SharedObjects.NoPaintPanel
             delG = np.CreateGraphics
-            SetFullRect(fullWid, StringHT(delG, delFont), 0)
+            Try
+                SetFullRect(fullWid, StringHT(delG, delFont), 0)
+            Finally
+                delG.Dispose()
+                np.Dispose()
+            End Try
         End If
         ' This is outside the Try. A zero width or height makes the Bitmap constructor throw
         ' to the caller.
         delBmp = New Bitmap(FullRectangle.Width, FullRectangle.Height)
+        Dim tG As Graphics = Nothing
         Try
-            Dim tG As Graphics = Graphics.FromImage(delBmp)
+            tG = Graphics.FromImage(delBmp)
             ThisOnesHeight = FullRectangle.Height
             Dim indent As Integer = 6
             Dim MaxNeeded As Integer = 0
@@ -1630,6 +1638,8 @@ Public Class DelinquencyUnitItems
             TotHeight += (StringHT(tG, delFont) + 2)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, gBrandName)
+        Finally
+            If Not tG Is Nothing Then tG.Dispose()
         End Try
         Dim ImageByteArray As Byte() = Nothing
 
@@ -1637,10 +1647,11 @@ Public Class DelinquencyUnitItems
             Dim ImageStream As New MemoryStream
             delBmp.Save(ImageStream, System.Drawing.Imaging.ImageFormat.Bmp)
             ImageByteArray = ImageStream.ToArray()
-            delBmp.Dispose()
-            delBmp = Nothing
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, gBrandName)
+        Finally
+            delBmp.Dispose()
+            delBmp = Nothing
         End Try
         Return ImageByteArray
     End Function
@@ -2021,6 +2032,7 @@ Public Class DelinquencyUnitItems
                 End If
             End If
         Next
+        bSend = mTemplateIDs.Count > 0
         Return bSend
     End Function
 
