@@ -173,6 +173,7 @@ Public Class ExistingDelinquencyUnitItem
 
 	Public Sub New(ByVal brepeating As Boolean)
 		MyBase.New()
+		mbIsRepeating = brepeating
 	End Sub
 
 	''' <summary>
