@@ -11,6 +11,8 @@ Public Class FrmManualDelinquencyFee
 
         ' Add any initialization after the InitializeComponent() call.
         mClientID = iClientID
+        mPostingDate = PostingDate
+        mTAcctID = TAcctID
         ' Fee types and cost centers must be loaded before the matching loops below, since those
         ' loops search the combo items.
         LoadFeeTypes()
