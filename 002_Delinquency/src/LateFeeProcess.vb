@@ -61,12 +61,14 @@ Public Class LateFeeProcess
 		Dim ds As New DataSet
 		Dim erMsg As String = ""
 		bad = "EXEC GetLinkedPostingCodesByLFP " & mLateFeeProcessID
-		' A failed fill only shows a message. Construction still goes on to read the PCS table.
+		' A failed fill only shows a message. Construction still goes on, with an empty list of linked codes.
 		If Not DT.SelectFill(bad, "PCS", ds, erMsg) Then MsgBox(erMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
 		mArAppliedPostingCodeIDs = New ArrayList
-		For Each drow As DataRow In ds.Tables("PCS").Rows()
-			mArAppliedPostingCodeIDs.Add(xNullFunctions.iNull(drow("PostingCodeID"), , True))
-		Next
+		If ds.Tables.Contains("PCS") Then
+			For Each drow As DataRow In ds.Tables("PCS").Rows()
+				mArAppliedPostingCodeIDs.Add(xNullFunctions.iNull(drow("PostingCodeID"), , True))
+			Next
+		End If
 	End Sub
 	Public Property Name As String
 		Set(value As String)
@@ -200,7 +202,7 @@ Public Class LateFeeProcess
 			' is deleted, then one row is inserted per entry in the list. An empty list leaves the
 			' rule with no links.
 			l_arSQL.Add("DELETE FROM LateFeeProcess_PostingCodes WHERE LateFeeProcessID = " & xNullFunctions.iNull(mLateFeeProcessID, 1, True))
-			For Each iInt As Integer In mArAppliedPostingCodeIDs
+			For Each iInt As Integer In AppliedPostingCodes
 				l_arSQL.Add("INSERT INTO LateFeeProcess_PostingCodes (LateFeeProcessID,PostingCodeID) VALUES (" & xNullFunctions.iNull(mLateFeeProcessID, 1, True) & "," & xNullFunctions.iNull(iInt, 1, True) & ")")
 			Next
 			' If this step fails, the rule row is already saved and its ID updated, so the stored
