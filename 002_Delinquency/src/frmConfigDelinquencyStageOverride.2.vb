@@ -89,7 +89,11 @@ Partial Public Class frmConfigDelinquencyStageOverride
         cboTemplates.Items.Add(Obj)
 
         sSQL = "EXEC LoadTemplates " & iNull(DocType, 1, True)
-        Globals.DT.SelectFill(sSQL, "Tmp", ds, sError)
+        If Not Globals.DT.SelectFill(sSQL, "Tmp", ds, sError) Then
+            MsgBox("Error loading templates." & vbCrLf & sError, MsgBoxStyle.Exclamation, gBrandName)
+            cboTemplates.SelectedIndex = 0
+            Exit Sub
+        End If
 
         For Each dr As DataRow In ds.Tables("Tmp").Rows
             Obj = New ListItem(sNull(dr("Name"), 0, True), iNull(dr("TemplateID"), 0, True))
