@@ -196,17 +196,20 @@ Partial Public Class frmConfigDelinquencyStageOverride
                     ' This soft-deletes the client's existing override for this fee on every row,
                     ' before the changed-or-unchanged check below. An unchanged fee therefore ends
                     ' with no live override for this client.
-                    DT.ExecuteSQL(SQL, _Err, Nothing)
+                    If Not DT.ExecuteSQL(SQL, _Err, Nothing) Then
+                        MsgBox(_Err, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                        Exit Sub
+                    End If
 
                     'Only if something was changed, do we add anything to the database in the 'DelinquencyStageFeeOverrides' table.
                     If _amount <> Fee.Amount OrElse _percentageamount <> Fee.PercentageAmount Then
 
                         'Add the new or updated fee override.
                         Dim FeeOver As DelinquencyFeeOverride = Nothing
-                        ' An override already held on mDelS for this fee is reused. A new one is
-                        ' created only when none matches.
+                        ' An override already held on mDelS for this client and fee is reused. A new
+                        ' one is created only when none matches.
                         For Each dco As DelinquencyFeeOverride In mDelS.DelinquencyFeeOverrides
-                            If dco.FeeID = Fee.FeeID Then
+                            If dco.FeeID = Fee.FeeID AndAlso dco.ClientID = ClientID Then
                                 FeeOver = dco
                                 Exit For
                             End If
@@ -430,9 +433,15 @@ Partial Public Class frmConfigDelinquencyStageOverride
         ' The stage is reloaded by StageID. Its fees are loaded for the stage's process and the
         ' current client.
         SQL = "EXEC LoadDelinquencyStage " & iNull(mDelS.StageID)
-        DT.SelectFill(SQL, "DS", ds, _Err)
+        If Not DT.SelectFill(SQL, "DS", ds, _Err) Then
+            MsgBox(_Err, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
+            Exit Sub
+        End If
         SQL = "EXEC LoadDelinquencyStageFees " & iNull(mDelS.ProcessID) & ", " & iNull(mClientID)
-        DT.SelectFill(SQL, "DF", ds, _Err)
+        If Not DT.SelectFill(SQL, "DF", ds, _Err) Then
+            MsgBox(_Err, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
+            Exit Sub
+        End If
         ' mDelS is rebuilt from the loaded stage rows. With several rows the last one wins, and
         ' with none the current mDelS stays.
         For Each dr As DataRow In ds.Tables("DS").Rows

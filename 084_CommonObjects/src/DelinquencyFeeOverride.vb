@@ -63,6 +63,12 @@ Imports System.Data.OleDb
 
     End Sub
 
+    Public ReadOnly Property ClientID() As Integer
+        Get
+            Return mClientID
+        End Get
+    End Property
+
     Public Property FeeID() As Integer
         Get
             Return mFeeID
