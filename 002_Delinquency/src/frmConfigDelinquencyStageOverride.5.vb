@@ -19,13 +19,13 @@ Partial Public Class frmConfigDelinquencyStageOverride
      ' numbers as an amount, and anything else reverts to the stored fee.
      If e.ColumnIndex = 2 Then
        Dim data As String = ""
-       data = dgFees.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
+       data = Convert.ToString(dgFees.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
 
        If data.Contains("%") Then
          ' The text minus the "%" sign is read as a whole percent, so "12.5%" becomes 12.5, is
          ' divided by 100 to 0.125, and FormatPercent shows it as "12.50%".
-         Dim percentageValue As Decimal = CDec(data.Trim().TrimEnd("%"))
-         If IsNumeric(percentageValue) Then
+         If IsNumeric(data.Trim().TrimEnd("%")) Then
+           Dim percentageValue As Decimal = CDec(data.Trim().TrimEnd("%"))
            'Convert to decimal from per cent
            dgFees.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = FormatPercent(decNull(percentageValue / 100))
          Else
