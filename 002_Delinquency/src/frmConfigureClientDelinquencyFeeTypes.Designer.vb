@@ -23,8 +23,9 @@ Partial Class frmConfigureClientDelinquencyFeeTypes
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmConfigureClientDelinquencyFeeTypes))
+        Me.components = New System.ComponentModel.Container()
         Me.btnClose = New ControlsLib.DJButton()
-        Me.ImageList2 = New System.Windows.Forms.ImageList()
+        Me.ImageList2 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnSave = New ControlsLib.DJButton()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.lblProcessName = New System.Windows.Forms.Label()
