@@ -1,6 +1,8 @@
 using System;
+using System.Reflection;
 using APBusiness.Models.InvoiceActions;
 using APEmptyClasses.Functions;
+using APForms.EventArguments;
 using APForms.UserControls;
 using APStatic.Enums;
 using Xunit;
@@ -34,6 +36,35 @@ namespace APForms.Tests
 
             using (var item = new ucWorkFlowItem(stage, actions, conn, Caliber.Models.CreateEmptyClass.GetManagementCompany(), false))
                 Assert.Equal(complete, item.IsStageComplete());
+        }
+
+        // A stage shown complete (its one approval saved) that the user then unticks is reported to
+        // the workflow as undone, so the steps after it are reset.
+        [Fact]
+        public void UntickingACompletedStageReportsItIncomplete()
+        {
+            if (!LoggingService.LogService.IsInitialized) LoggingService.LogService.InitSerilog("tests", key => null);
+            var stage = new CreateEmptyClass().GetEmptyStage();
+            stage.StageID = 5;
+            stage.StageName = "Manager";
+            stage.ActionCount = 1;
+            var actions = new APAFactory().CreateInvoiceActionList();
+            actions.Add(new APAGeneric { ActionID = 10, StageID = 5, TakenBy = 2, ActionTakenDate = new DateTime(2024, 3, 4), ActionType = APEnums.WorkFlowActionTypes.FullyApproved });
+            var conn = new Caliber.Models.General.UserConnection("", "", 5, 1, "ann", "", "Ann");
+
+            using (var item = new ucWorkFlowItem(stage, actions, conn, Caliber.Models.CreateEmptyClass.GetManagementCompany(), false))
+            {
+                var box = (DevExpress.XtraEditors.CheckEdit)typeof(ucWorkFlowItem).GetField("chkComplete", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(item);
+                Assert.True(box.Checked);
+                StageEventArgs reported = null;
+                item.StageChanged += (s, e) => reported = e;
+
+                box.Checked = false;
+
+                Assert.NotNull(reported);
+                Assert.True(reported.Incompleted);
+                Assert.False(reported.Completed);
+            }
         }
     }
 }
