@@ -39,6 +39,19 @@ namespace APFunctions.Tests
             Assert.Equal(expected.ToString(), string.Join(",", trueOnes));
         }
 
+        [Fact]
+        public void HeldAndRejectedInvoicesShowThoseStatuses()
+        {
+            var invoice = new CreateEmptyClass().GetEmptyInvoice();
+            invoice.InvoiceDetails.Status.OnHold = true;
+            invoice.InvoiceDetails.Status.Rejected = true;
+
+            var statuses = new InvoiceFunctions().InvoiceStatuses(invoice);
+
+            Assert.True(statuses.Single(s => s.StatusType == APEnums.APStatus.OnHold).StatusIsTrue);
+            Assert.True(statuses.Single(s => s.StatusType == APEnums.APStatus.Rejected).StatusIsTrue);
+        }
+
         [Theory]
         [InlineData(0, false)]
         [InlineData(-5, true)]
