@@ -1209,10 +1209,12 @@ Public Class DelinquencyUnitItems
                 ' bottom. It is only recomputed while existing items are present, and
                 ' OpenDelBox exposes it.
                 mExDelBox = New Rectangle(mFullRectangle.Right - mExDelLeftOffset, mFullRectangle.Bottom - mExDelBottomOffset, mExDelRecWid, mExDelRecHt)
-                g.DrawRectangle(New Pen(Brushes.Gray, 2), New Rectangle(1, yStart, mFullRectangle.Width - 20, mFullRectangle.Height))
-                g.FillRectangle(New SolidBrush(mExDelBackCol), mExDelBox)
-                g.DrawImage(OpenDelIcon, New Point(mExDelBox.X + 1, mExDelBox.Y + 1))
-                g.DrawRectangle(New Pen(mExDelForeCol, 1), mExDelBox)
+                Using borderPen As New Pen(Brushes.Gray, 2), boxBrush As New SolidBrush(mExDelBackCol), boxPen As New Pen(mExDelForeCol, 1)
+                    g.DrawRectangle(borderPen, New Rectangle(1, yStart, mFullRectangle.Width - 20, mFullRectangle.Height))
+                    g.FillRectangle(boxBrush, mExDelBox)
+                    g.DrawImage(OpenDelIcon, New Point(mExDelBox.X + 1, mExDelBox.Y + 1))
+                    g.DrawRectangle(boxPen, mExDelBox)
+                End Using
             End If
 
         Catch ex As Exception
