@@ -82,7 +82,11 @@ Partial Public Class frmDelinquencyStage
         ' Concatenating the enum with & appends its numeric value as the procedure argument.
         jsHoldSelect = "EXEC LoadTemplates " & nTemplateType
 
-        DT.SelectFill(jsHoldSelect, "Tmp", ds, ErrorString)
+        If Not DT.SelectFill(jsHoldSelect, "Tmp", ds, ErrorString) Then
+            MsgBox("Error loading templates." & vbCrLf & ErrorString, MsgBoxStyle.Exclamation, gBrandName)
+            Me.cboTemplates.SelectedIndex = 0
+            Exit Sub
+        End If
 
         Dim dr As DataRow
         For Each dr In ds.Tables("Tmp").Rows
