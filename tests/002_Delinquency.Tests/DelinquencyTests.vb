@@ -70,6 +70,15 @@ Public Class FeeTests
     End Sub
 
     <Fact>
+    Public Sub SendLetter_IsSetByTheTemplatesOfTheCheckedItemsWithALetter()
+        Dim items As New DelinquencyUnitItems(1)
+        items.NewDelinquencyItems.Add(New DelinquencyUnit With {.ProcessID = 7, .StageDisplayOrder = 2, .SendLetterProperty = True, .TemplateID = 12})
+        items.NewDelinquencyItems.Add(New DelinquencyUnit With {.ProcessID = 7, .StageDisplayOrder = 3, .TemplateID = 13})
+        Assert.True(items.SendLetter)
+        Assert.Equal({12}, items.TemplateIDS.Cast(Of Integer)().ToArray())
+    End Sub
+
+    <Fact>
     Public Sub RunProcessMaxStageProcess_FloorsEachProcessAtTheCurrentStage()
         Dim items As New DelinquencyUnitItems(1) With {.MostAdvancedDelStageDisplayOrder = 6}
         items.NewDelinquencyItems.Add(Item(2))
