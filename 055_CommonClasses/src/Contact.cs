@@ -451,6 +451,7 @@ namespace CommonClasses
                 if (b != null) {
                     MemoryStream ms = new MemoryStream();
                     ms.Write(b, 0, b.Length);
+                    ms.Position = 0;
                     if (b.Length > 1) {
                         using (Bitmap tmp = new Bitmap(ms)) {
                             Photo1 = new Bitmap(tmp);
@@ -465,6 +466,7 @@ namespace CommonClasses
                     if (b != null) {
                         ms2 = new MemoryStream();
                         ms2.Write(b, 0, b.Length);
+                        ms2.Position = 0;
                         if (b.Length > 1) {
                             using (Bitmap tmp = new Bitmap(ms2)) {
                                 Photo2 = new Bitmap(tmp);
