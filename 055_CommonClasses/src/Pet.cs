@@ -110,6 +110,7 @@ namespace CommonClasses
                 // Convert byte array to bitmap
                 System.IO.MemoryStream ms = new System.IO.MemoryStream();
                 ms.Write(b, 0, b.Length);
+                ms.Position = 0;
 
                 // With zero or one byte returned, nothing is decoded and Photo keeps its current
                 // value.
