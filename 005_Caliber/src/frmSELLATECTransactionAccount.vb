@@ -197,8 +197,8 @@ Partial Public Class frmMCBTransactionAccount
             Dim sError As String = ""
             Dim dtVoidDate As DateTime = Today
             Dim sVoidReason As String = ""
-            Dim fReason As New Global.APVBCheckPrinting.frmReason(Global.APVBCheckPrinting.frmReason.ReasonCodes.InvoiceVoid, invoiceTransaction.InvoiceModel.APBasis)
             If Not invoiceTransaction.InvoiceModel Is Nothing Then
+                Dim fReason As New Global.APVBCheckPrinting.frmReason(Global.APVBCheckPrinting.frmReason.ReasonCodes.InvoiceVoid, invoiceTransaction.InvoiceModel.APBasis)
                 ' Refund invoices carry an AR refund transaction that the void also reverses, so
                 ' the user must confirm first.
                 If invoiceTransaction.InvoiceModel.Refund AndAlso MsgBox("This invoice is for a homeowner refund, reversing this invoice will cause the refund AR Transaction to be reversed.  Do you wish to continue?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, gBrandName) = MsgBoxResult.No Then Return
