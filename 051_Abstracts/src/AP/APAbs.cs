@@ -52,8 +52,8 @@ namespace Abstracts.AP
         public override bool Equals(object obj)
         {
             // Only subclasses take the typed path. An instance of exactly this type cannot exist
-            // because the class is abstract. A null obj throws here rather than returning false.
-            if(obj.GetType().IsSubclassOf(typeof(APStageAbs)))
+            // because the class is abstract. A null obj returns false.
+            if(obj != null && obj.GetType().IsSubclassOf(typeof(APStageAbs)))
             {
                 return Equals(obj as APStageAbs);
             }
@@ -406,7 +406,7 @@ namespace Abstracts.AP
 
         public override bool Equals(object obj)
         {
-            if (obj.GetType().IsSubclassOf(typeof(APWFAdditionalOptionsAbs)))
+            if (obj != null && obj.GetType().IsSubclassOf(typeof(APWFAdditionalOptionsAbs)))
             {
                 return Equals(obj as APWFAdditionalOptionsAbs);
             }
@@ -464,7 +464,7 @@ namespace Abstracts.AP
 
         public override bool Equals(object obj)
         {
-            if (obj.GetType().IsSubclassOf(typeof(APWFStageParameterAbs)))
+            if (obj != null && obj.GetType().IsSubclassOf(typeof(APWFStageParameterAbs)))
             {
                 return Equals(obj as APWFStageParameterAbs);
             }
@@ -583,7 +583,7 @@ namespace Abstracts.AP
 
         public override bool Equals(object obj)
         {
-            if(obj.GetType().IsSubclassOf(typeof(APWorkFlowProcessAbs)))
+            if(obj != null && obj.GetType().IsSubclassOf(typeof(APWorkFlowProcessAbs)))
             {
                 return Equals(obj as APWorkFlowProcessAbs);
             }
@@ -693,7 +693,7 @@ namespace Abstracts.AP
         }
         public override bool Equals(object obj)
         {
-            if (obj.GetType().IsSubclassOf(typeof(APInvoiceDatesAbs)))
+            if (obj != null && obj.GetType().IsSubclassOf(typeof(APInvoiceDatesAbs)))
             {
                 return Equals(obj as APInvoiceDatesAbs);
             }
