@@ -92,8 +92,8 @@ namespace Abstracts.AP {
 		/// <returns></returns>
 		public override bool Equals(object obj) {
 			// Any subclass of APInvoiceAbs is compared field by field. Other types fall back to
-			// reference equality. A null obj throws here.
-			if (obj.GetType().IsSubclassOf(typeof(APInvoiceAbs)))
+			// reference equality. A null obj returns false.
+			if (obj != null && obj.GetType().IsSubclassOf(typeof(APInvoiceAbs)))
 				return Equals((APInvoiceAbs)obj);
 			return base.Equals(obj);
 		}
@@ -613,7 +613,7 @@ namespace Abstracts.AP {
 		/// <param name="obj"></param>
 		/// <returns></returns>
 		public override bool Equals(object obj) {
-			if (obj.GetType().IsSubclassOf(typeof(APInvoiceActionListABS)))
+			if (obj != null && obj.GetType().IsSubclassOf(typeof(APInvoiceActionListABS)))
 				return Equals((APInvoiceActionListABS) obj);
 			return base.Equals(obj);
 		}
