@@ -21,7 +21,7 @@ namespace Abstracts.General
 
         public override bool Equals(object obj)
         {
-            if (obj.GetType().IsSubclassOf(typeof(CostCenterDisplayObjABS)))
+            if (obj != null && obj.GetType().IsSubclassOf(typeof(CostCenterDisplayObjABS)))
             {
                 return this.Equals((CostCenterDisplayObjABS)obj);
             }
