@@ -406,6 +406,10 @@ namespace TALBERO.DataVault.Sdk
 			while (retryCount <= retryMax)
 			{
 				await this.AuthenticateAsync<TResourceType>();
+				if (dataTaskInfo.Response != null)
+				{
+					dataTaskInfo.Response.Close();
+				}
 				switch (httpTaskType)
 				{
 					case HttpTaskType.GetRequest:
