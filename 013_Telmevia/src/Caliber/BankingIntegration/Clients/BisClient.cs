@@ -95,8 +95,7 @@ namespace Caliber.BankingIntegration.Clients
                 if (!result.IsSuccessStatusCode)
                 {
                     // A failed status turns the response body into the exception message. The
-                    // catch below then flattens it into a new message and drops the original stack
-                    // and inner exception.
+                    // catch below wraps it in a new message and keeps it as the inner exception.
                     throw new Exception(await result.Content.ReadAsStringAsync());
                 }
                 return JsonConvert.DeserializeObject<Balance>(await result.Content.ReadAsStringAsync());
@@ -105,7 +104,7 @@ namespace Caliber.BankingIntegration.Clients
             {
                 // Also catches the ArgumentException from ToPathSegment and rethrows it as a plain
                 // Exception.
-                throw new Exception("Error getting balance from " + _bankName + ". \nException: " + exception.Message);
+                throw new Exception("Error getting balance from " + _bankName + ". \nException: " + exception.Message, exception);
             }
         }
 
@@ -115,7 +114,7 @@ namespace Caliber.BankingIntegration.Clients
 
             try
             {
-                // The header is set inside the try here, unlike in GetBalanceAsync. Unlike the
+                // The header is set inside the try here, unlike in GetBalanceAsync. As in the
                 // other calls, failures keep the original exception as InnerException.
                 var urlTransfer = $"{_client.BaseAddress}Accounts/{ToPathSegment(transferRequest.AccountFrom)}/Transfer";
                 var data = JsonConvert.SerializeObject(new
@@ -273,7 +272,7 @@ namespace Caliber.BankingIntegration.Clients
             }
             catch (Exception exception)
             {
-                throw new Exception("Error getting check images from " + _bankName + ". \nException: " + exception.Message);
+                throw new Exception("Error getting check images from " + _bankName + ". \nException: " + exception.Message, exception);
             }
         }
 
@@ -322,7 +321,7 @@ namespace Caliber.BankingIntegration.Clients
             catch (Exception exception)
             {
                 // The message says "check images" even though this call is for payment images.
-                throw new Exception("Error getting check images from " + _bankName + ". \nException: " + exception.Message);
+                throw new Exception("Error getting check images from " + _bankName + ". \nException: " + exception.Message, exception);
             }
         }
 
@@ -360,7 +359,7 @@ namespace Caliber.BankingIntegration.Clients
             }
             catch (Exception exception)
             {
-                throw new Exception("Error getting bank statement from " + _bankName + ". \nException: " + exception.Message);
+                throw new Exception("Error getting bank statement from " + _bankName + ". \nException: " + exception.Message, exception);
             }
         }
 
@@ -399,7 +398,7 @@ namespace Caliber.BankingIntegration.Clients
             }
             catch (Exception exception)
             {
-                throw new Exception("Error getting bank statements from " + _bankName + ". \nException: " + exception.Message);
+                throw new Exception("Error getting bank statements from " + _bankName + ". \nException: " + exception.Message, exception);
             }
         }
 
@@ -456,7 +455,7 @@ namespace Caliber.BankingIntegration.Clients
             }
             catch (Exception exception)
             {
-                throw new Exception("Error getting transactions from " + _bankName + ". \nException: " + exception.Message);
+                throw new Exception("Error getting transactions from " + _bankName + ". \nException: " + exception.Message, exception);
             }
         }
     }
