@@ -27,8 +27,8 @@ namespace Caliber.BankingIntegration.Converters
             if (token.Type == JTokenType.String)
             {
                 // A string token is parsed and returned as a decimal, e.g. "12.5" gives
-                // 12.5. Parsing follows the current culture.
-                return decimal.Parse(token.ToString());
+                // 12.5. Parsing uses the invariant culture, as writing does.
+                return decimal.Parse(token.ToString(), CultureInfo.InvariantCulture);
             }
 
             // JSON null is accepted only for decimal?. For a plain decimal it falls through to the
