@@ -62,6 +62,26 @@ public class BisClientTests
     }
 
     [Fact]
+    public async Task Stop_payment_amount_keeps_its_decimal_point_on_a_comma_culture()
+    {
+        var culture = System.Threading.Thread.CurrentThread.CurrentCulture;
+        System.Threading.Thread.CurrentThread.CurrentCulture = new System.Globalization.CultureInfo("de-DE");
+        try
+        {
+            using (var host = new LocalHost(r => LocalHost.Reply(200, "{\"BankKey\":\"K9\"}")))
+            {
+                await Client(host).StopPayment(new StopPaymentRequest { BankAccountNumber = "123", CheckNumber = "1001", Amount = 1234.5m });
+
+                Assert.Equal("1234.50", (string)JObject.Parse(host.Requests.Single().Body)["Amount"]);
+            }
+        }
+        finally
+        {
+            System.Threading.Thread.CurrentThread.CurrentCulture = culture;
+        }
+    }
+
+    [Fact]
     public async Task Transactions_are_asked_for_by_day_and_page_and_come_back_as_one_page()
     {
         var page = "{\"PageIndex\":2,\"PageSize\":100,\"TotalCount\":1,\"Data\":[{\"Date\":\"2024-03-05T00:00:00\",\"Description\":\"Dues\",\"CheckNumber\":\"77\",\"Amount\":5.25}]}";
