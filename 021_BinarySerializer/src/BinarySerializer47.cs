@@ -111,7 +111,7 @@ namespace BinarySerializer
             contentType = (BinaryContentType)sslStream.ReadByte();
             if (flag == 2)
             {
-                bytesRead = sslStream.Read(buffer, 0, 4);
+                ReadFully(sslStream, buffer);
                 length = CheckLength(BitConverter.ToInt32(buffer, 0));
                 buffer = new byte[Math.Min(length, 4096)];
                 using (MemoryStream memoryStream = new MemoryStream())
@@ -130,7 +130,7 @@ namespace BinarySerializer
             }
             else
             {
-                bytesRead = sslStream.Read(buffer, 0, 4);
+                ReadFully(sslStream, buffer);
                 length = CheckLength(BitConverter.ToInt32(buffer, 0));
                 buffer = new byte[Math.Min(length, 4096)]; // rewrite for storing incoming data
                 int bytesToReadKB = length / 1024;
@@ -166,7 +166,7 @@ namespace BinarySerializer
             byte flag = (byte)sslStream.ReadByte();
             sslStream.ReadByte();
 
-            bytesRead = await sslStream.ReadAsync(buffer, 0, 4);
+            ReadFully(sslStream, buffer);
 
 
             length = CheckLength(BitConverter.ToInt32(buffer, 0));
@@ -252,6 +252,12 @@ namespace BinarySerializer
             {
                 throw new EndOfStreamException();
             }
+            ReadFully(sslStream, buffer);
+            return (byte)flag;
+        }
+
+        private static void ReadFully(SslStream sslStream, byte[] buffer)
+        {
             int offset = 0;
             while (offset < buffer.Length)
             {
@@ -262,7 +268,6 @@ namespace BinarySerializer
                 }
                 offset += n;
             }
-            return (byte)flag;
         }
         
     }
