@@ -63,4 +63,35 @@ public class PayLeaseTests
     {
         Assert.Equal(status, ErrorCodes.GetErrorCode(code)?.Status);
     }
+
+    [Fact]
+    public void Property_row_becomes_property_xml_with_current_values()
+    {
+        var t = Table("PropertyReferenceID", "PropertyName", "Address", "City", "State", "PostalCode");
+        t.Rows.Add("P1", "Smith & Sons", "1 Main", "Town", "FL", "33000");
+        var p = new Property(t.Rows[0]);
+
+        Assert.Contains("<PropertyName>Smith &amp; Sons</PropertyName><StreetAddress>1 Main</StreetAddress><City>Town</City>", p.ToString());
+        p.City = "Newtown";
+        Assert.Contains("<City>Newtown</City>", p.ToString());
+    }
+
+    [Fact]
+    public void Resident_and_credentials_text_is_escaped_and_amount_written_with_a_point()
+    {
+        var culture = System.Threading.Thread.CurrentThread.CurrentCulture;
+        System.Threading.Thread.CurrentThread.CurrentCulture = new System.Globalization.CultureInfo("de-DE");
+        try
+        {
+            var xml = new Resident { ResidentID = "R1", LastName = "Lee & Co", Amount = 12.5m }.ToString();
+            Assert.Contains("<LastName>Lee &amp; Co</LastName>", xml);
+            Assert.Contains("<Amount>12.5</Amount>", xml);
+        }
+        finally
+        {
+            System.Threading.Thread.CurrentThread.CurrentCulture = culture;
+        }
+        var request = new PayLeaseRequest(new CredentialsRequest("u1", "name", "a<b&c", "key"), "Test", "ResidentImport", "<Residents/>").ToString();
+        Assert.Contains("<Password>a&lt;b&amp;c</Password>", request);
+    }
 }
