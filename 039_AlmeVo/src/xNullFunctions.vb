@@ -99,15 +99,15 @@ Public Module xNullFunctions
     End Function
 
     Public Function dblQNull(ByVal input As String) As String
-        Return """" & sNull(input) & """"
+        Return """" & sNull(input).Replace("""", """""") & """"
     End Function
     ''' <summary>
-    ''' Input must not be Nothing, or Contains throws. Only text with a comma or apostrophe gets
-    ''' double quotes.
+    ''' Nothing gives empty text. Text with a comma, apostrophe, double quote or line break gets
+    ''' double quotes, with inner double quotes doubled.
     ''' </summary>
     Public Function dblQNullCond(ByVal input As String) As String
-        If input.Contains(",") Or input.Contains("'") Then
-            Return """" & sNull(input) & """"
+        If sNull(input).IndexOfAny({","c, "'"c, """"c, ControlChars.Cr, ControlChars.Lf}) >= 0 Then
+            Return dblQNull(input)
         End If
         Return sNull(input)
 
@@ -482,9 +482,7 @@ Public Module xNullFunctions
                 End If
             End If
 
-            ' On the write path, value must not be Nothing, because ToString here is outside the
-            ' Try.
-            If value.ToString = "" And AllowNull Then Return "NULL"
+            If (value Is Nothing OrElse value.ToString = "") And AllowNull Then Return "NULL"
             Try
                 Return "'" & value.ToString & "'"
             Catch x As Exception
