@@ -58,6 +58,18 @@ public class ScheduleTests
     }
 
     [Fact]
+    public void Local_time_set_on_a_schedule_is_read_back()
+    {
+        var cron = new QuartzCron("0 0 12 * * ?");
+        var local = DateTime.Today.AddHours(8).AddMinutes(30);
+
+        cron.ScheduledTimeLocal = local;
+
+        Assert.Equal(local.ToUniversalTime().Hour.ToString(), cron.Hour.Value);
+        Assert.Equal(new[] { 8, 30 }, new[] { cron.ScheduledTimeLocal.Hour, cron.ScheduledTimeLocal.Minute });
+    }
+
+    [Fact]
     public void Job_text_for_a_scheduled_job()
     {
         var job = new ScheduledJob { JobType = "LockboxImport", CronExpression = "0 0 12 * * ?" };
@@ -131,6 +143,29 @@ public class TaskAgentClientTests
             Assert.Contains("name=formFile; filename=" + Path.GetFileName(file), r.Body);
         }
         File.Delete(file);
+    }
+
+    [Fact]
+    public async Task Refused_lockbox_file_without_a_body_maps_the_status()
+    {
+        var file = Path.GetTempFileName();
+        using (var host = new LocalHost(r => LocalHost.Reply(401, "")))
+        {
+            var request = new LockboxImportRequest { ScheduledJobId = 3, FileTemplateId = 8 };
+            await Assert.ThrowsAsync<AuthenticationException>(() => new TaskAgentClient(host.Url.TrimEnd('/'), "t").GetLockboxTransactionsAsync(request, file));
+        }
+        File.Delete(file);
+    }
+
+    [Fact]
+    public void Credential_is_fetched_by_the_whole_username()
+    {
+        using (var host = new LocalHost(r => LocalHost.Reply(200, "{}")))
+        {
+            new TaskAgentClient(host.Url.TrimEnd('/'), "t").GetCredentialByUsername("office#2");
+
+            Assert.Equal("/thirdpartycredential/username/office%232", host.Requests.Single().Path);
+        }
     }
 
     [Fact]
