@@ -71,6 +71,22 @@ namespace SendGridLibraryStandard.Tests
         }
 
         [Fact]
+        public void Send_KeepsCopiesWhoseAddressEndsAnotherRecipients()
+        {
+            var m = Message("Dues");
+            m.To.Clear();
+            m.To.Add("maryann@owners.test");
+            m.Bcc.Add("ann@owners.test");
+            m.CC.Add("ryann@owners.test");
+
+            Funcs().Send(m, null, null, 1);
+
+            var p = JObject.Parse(api.Body)["personalizations"][0];
+            Assert.Equal(new[] { "ann@owners.test" }, Emails(p["bcc"]));
+            Assert.Equal(new[] { "ryann@owners.test" }, Emails(p["cc"]));
+        }
+
+        [Fact]
         public void Send_GivesABlankBodyTheFixedLine()
         {
             Funcs().Send(Message("  "), null, null, 1);
