@@ -97,9 +97,9 @@ namespace MibeNo.Helpers
             // check if coming from an empty string builder
             if (sb.Length > originalLength)
             {
-                // Inserts '?' unless the url already ends with one. For example, "base" plus
+                // Inserts '?' unless the url already holds one. For example, "base" plus
                 // "&a=1&b=2" becomes "base?&a=1&b=2", and the Replace then gives "base?a=1&b=2".
-                if (originalLength == 0 || sb[originalLength - 1] != '?')
+                if (originalLength == 0 || sb.ToString(0, originalLength).IndexOf('?') < 0)
                 {
                     sb.Insert(originalLength, '?');
                 }
