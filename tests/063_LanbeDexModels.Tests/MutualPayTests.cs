@@ -1,7 +1,9 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
+using System.Text;
 using LanbeDex;
+using LanbeDex.Helpers;
 using LanbeDex.Models;
 using Newtonsoft.Json.Linq;
 using Tests;
@@ -72,5 +74,14 @@ public class MutualPayTests
 
         Assert.StartsWith("An error occurred while posting the stop payment.", ex.Message);
         Assert.StartsWith(reason, ex.InnerException.Message);
+    }
+
+    [Fact]
+    public void Query_string_escapes_values_and_extends_a_query_already_in_the_url()
+    {
+        var url = new StringBuilder("http://localhost/bankAccounts/accountTransfer?page=2");
+        new HttpHelper().BuildQueryString(url, new PostAccountTransferRequest { Amount = "5.00", Memo = "Rent & fees" });
+
+        Assert.Equal("http://localhost/bankAccounts/accountTransfer?page=2&amount=5.00&memo=Rent%20%26%20fees", url.ToString());
     }
 }

@@ -3,6 +3,7 @@ using System.Drawing;
 using System.Drawing.Imaging;
 using System.IO;
 using System.Linq;
+using System.Text;
 using MibeNo;
 using MibeNo.Helpers;
 using MibeNo.Models;
@@ -59,5 +60,14 @@ public class MelriBexTests
         var query = new HttpHelper().BuildQueryString(new ApCheckApiRequest { PmcCouponId = "P", CheckNumber = "7" });
 
         Assert.Equal("?checkNumber=7&pmcCouponId=P", query);
+    }
+
+    [Fact]
+    public void Query_string_escapes_values_and_extends_a_query_already_in_the_url()
+    {
+        var url = new StringBuilder("http://localhost/ap/checkimage?page=2");
+        new HttpHelper().BuildQueryString(url, new ApCheckApiRequest { HoaCouponId = "Oak & Elm", CheckNumber = "7" });
+
+        Assert.Equal("http://localhost/ap/checkimage?page=2&checkNumber=7&hoaCouponId=Oak%20%26%20Elm", url.ToString());
     }
 }

@@ -32,5 +32,21 @@ namespace Caliber.GLModels.Tests
             Assert.Equal(APEnums.GLSources.AP, t.GetGLSource());
         }
 
+        [Fact]
+        public void StoredLineWithEmptyCellsLoads()
+        {
+            var t = new DataTable();
+            foreach (var c in new[] { "GLID", "ClientID", "TransactionID", "AccountID", "AccountName", "AccountNumber", "Debit", "Amount", "IsDeleted",
+                "DateCreated", "PostingDate", "Source", "CostCenterID", "Description", "Reconciled", "ReconciledID", "CreatedBy", "LastModified",
+                "ModifiedBy", "LongDescription" })
+                t.Columns.Add(c, typeof(object));
+            var r = t.Rows.Add(5, 12, 40, 7, "Operating Cash", "1000", true, 25m, false, new DateTime(2024, 3, 1));
+            r["Source"] = APEnums.GLSources.AP;
+
+            var line = new GLRecord(r, new GLAccountDisplayObj());
+
+            Assert.Equal(new object[] { 5, 7, 25m, APEnums.GLSources.AP, 0, false }, new object[] { line.GLID, line.Account.AccountID, line.Amount, line.Source, line.CostCenterDisplay.CostCenterID, line.Reconciled });
+        }
+
     }
 }

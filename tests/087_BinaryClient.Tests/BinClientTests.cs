@@ -124,7 +124,8 @@ namespace BinaryClient.Tests
                         var p = ds.Tables.Add("Params");
                         p.Columns.Add("Name");
                         p.Columns.Add("Value");
-                        p.Rows.Add("@Out", "42");
+                        // spOwner answers with a name written in more bytes than characters.
+                        p.Rows.Add("@Out", (string)request.Parameters["spName"] == "spOwner" ? "Zoë Brontë" : "42");
                         var js = Encoding.UTF8.GetBytes(JsonConvert.SerializeObject(ds));
                         stream.Write(BitConverter.GetBytes(js.Length), 0, 4);
                         stream.Write(js, 0, js.Length);
@@ -167,14 +168,16 @@ namespace BinaryClient.Tests
             Assert.Equal(new object[] { 2, DBNull.Value, -3m, DBNull.Value }, t.Rows[1].ItemArray);
         }
 
-        [Fact]
-        public void ExecuteSPFill_SplitsTheParameterJsonFromTheResultSets()
+        [Theory]
+        [InlineData("spGet", "42")]
+        [InlineData("spOwner", "Zoë Brontë")]
+        public void ExecuteSPFill_SplitsTheParameterJsonFromTheResultSets(string spName, string value)
         {
             var dsP = new DataSet();
             var ds = new DataSet();
             string er = "";
-            Assert.True(Client().ExecuteSPFill("{}", "spGet", ref dsP, "Units", ref ds, ref er), er);
-            Assert.Equal("42", dsP.Tables["Params"].Rows[0]["Value"]);
+            Assert.True(Client().ExecuteSPFill("{}", spName, ref dsP, "Units", ref ds, ref er), er);
+            Assert.Equal(value, dsP.Tables["Params"].Rows[0]["Value"]);
             Assert.Equal(2, ds.Tables["Owners"].Rows.Count);
         }
 

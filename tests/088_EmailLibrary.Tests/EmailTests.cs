@@ -83,6 +83,7 @@ namespace EmailLibrary.Tests
         [Theory]
         [InlineData("Ann@Owners.test; ann@owners.test ;BOB@x.test", null, "ann@owners.test; bob@x.test", "4B")]
         [InlineData("bob@x.test", "L-17", "bob@x.test", "L-17")]
+        [InlineData("bob@x.test;", null, "bob@x.test", "4B")]
         public void ARowsEmailsAreLowerCasedAndDeduplicated_AndALotNumberGoesBeforeTheUnit(string emails, string lot, string emailString, string lotUnit)
         {
             var r = new EmailAlertRecipient(Row(emails, lot));
