@@ -100,7 +100,7 @@ Public Class CheckPage
 
     ''' <summary>
     ''' Returns a bitmap the size of the check with void.gif centered on it. On any error it returns
-    ''' Nothing, or the bitmap as far as it was drawn.
+    ''' Nothing.
     ''' </summary>
     Public Function VoidedCheckImage(res As Integer) As Bitmap
         Dim bmp As Bitmap = Nothing
@@ -110,17 +110,20 @@ Public Class CheckPage
             GCwrap.Collect()
             System.Windows.Forms.Application.DoEvents()
             bmp = New Bitmap(iWidth, iHeight)
-            Dim g As Graphics = System.Drawing.Graphics.FromImage(bmp)
-            bmp.SetResolution(res, res)
-            ' The manifest resource name is namespace plus file name. If the name does not match,
-            ' the stream is null and the constructor throws, which is caught above.
-            Dim vbmpvoid As New Bitmap(Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("Common_Objects.void.gif"))
-            ' Centered by half the size difference, e.g. (2550 - 600) / 2 = 975 for a 600 px wide
-            ' image.
-            g.DrawImage(vbmpvoid, CInt((mCheck.Image.Width - vbmpvoid.Width) / 2), CInt((mCheck.Image.Height - vbmpvoid.Height) / 2))
+            Using g As Graphics = System.Drawing.Graphics.FromImage(bmp)
+                bmp.SetResolution(res, res)
+                ' The manifest resource name is namespace plus file name. If the name does not match,
+                ' the stream is null and the constructor throws; the catch then returns Nothing.
+                Using stream As IO.Stream = Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("Common_Objects.void.gif"), vbmpvoid As New Bitmap(stream)
+                    ' Centered by half the size difference, e.g. (2550 - 600) / 2 = 975 for a 600 px wide
+                    ' image.
+                    g.DrawImage(vbmpvoid, CInt((mCheck.Image.Width - vbmpvoid.Width) / 2), CInt((mCheck.Image.Height - vbmpvoid.Height) / 2))
+                End Using
+            End Using
 
         Catch ex As Exception
-
+            If bmp IsNot Nothing Then bmp.Dispose()
+            bmp = Nothing
         End Try
         Return bmp
 
