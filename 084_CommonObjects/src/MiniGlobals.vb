@@ -74,13 +74,14 @@ Public Class MiniGlobals
                         End If
                     End If
                     MsgBox("Caliber is unable to access a roaming profile. You will now be prompted to provide an alternative folder.", MsgBoxStyle.Exclamation, gBrandName)
-                    Dim FBD As New FolderBrowserDialog
-                    FBD.Description = "Select a folder:"
-                    FBD.SelectedPath = "C:\"
-                    FBD.ShowNewFolderButton = True
-                    If FBD.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-                        UserItemsPath = FBD.SelectedPath
-                    End If
+                    Using FBD As New FolderBrowserDialog
+                        FBD.Description = "Select a folder:"
+                        FBD.SelectedPath = "C:\"
+                        FBD.ShowNewFolderButton = True
+                        If FBD.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                            UserItemsPath = FBD.SelectedPath
+                        End If
+                    End Using
                     If System.IO.Directory.Exists(UserItemsPath) Then
                         ' The Caliber subfolder is created if needed, and the returned path ends
                         ' with a backslash.
