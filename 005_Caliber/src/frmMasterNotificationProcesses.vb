@@ -189,7 +189,11 @@ Public Class frmMasterNotificationProcesses
         li = New Common_Objects.ListItem("[none]", 0)
         cboTemplates.Items.Add(li)
         sQRY = "EXEC LoadTemplates " & iNull(ttype)
-        Globals.DT.SelectFill(sQRY, "Tmp", ds, sErr)
+        If Not Globals.DT.SelectFill(sQRY, "Tmp", ds, sErr) Then
+            MsgBox("Error loading templates." & vbCrLf & sErr, MsgBoxStyle.Exclamation, gBrandName)
+            cboTemplates.SelectedIndex = 0
+            Exit Sub
+        End If
 
         For Each dro As DataRow In ds.Tables("Tmp").Rows
             li = New Common_Objects.ListItem(sNull(dro("Name")), iNull(dro("TemplateID")))
