@@ -178,7 +178,10 @@ Partial Public Class frmTemplatesCE
             pnode.Nodes.Clear()
             ' need to get the next level down of subordinates for the primary nodes.
             sSql = "EXEC LoadTemplates " & iNull(tu, 1, True)
-            Call DT.SelectFill(sSql, "Temp", tempDS, errString)
+            If Not DT.SelectFill(sSql, "Temp", tempDS, errString) Then
+                MsgBox(errString, MsgBoxStyle.Exclamation, gBrandName)
+                Exit Sub
+            End If
             For Each cRow As DataRow In tempDS.Tables("Temp").Rows
                 Dim tempText = sNull(cRow.Item("Name"), 0, True)
                 ' Find out if this is the default template
