@@ -134,6 +134,10 @@ namespace APBusiness.Tests
             Assert.False(s.IsComplete(list));
             Assert.Equal(A.MgrToggle, s.WorkFlowActionType(true));
             Assert.Equal(A.MgrNoAction, s.WorkFlowActionType(false));
+            // The reversal itself is no approval, also where one action completes the stage.
+            var one = new APWorkFlowStage { StageID = 5, Type = W.MgrApproveable, ActionCount = 1 };
+            one.AddApproval(new APAGeneric { StageID = 5, ActionType = A.Reversed });
+            Assert.False(one.IsComplete(list));
         }
     }
 }
