@@ -424,9 +424,6 @@ namespace CommonClasses
 
                         bool _return = d.UploadObject(signatureBits, "ClientContacts", "ClientContactID", "Signature", ref id, ref eMsg);
 
-                        ms.Close();
-                        ms.Dispose();
-
                         return _return;
                     }
                 }

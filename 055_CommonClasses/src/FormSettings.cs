@@ -49,10 +49,6 @@ namespace CommonClasses
                         DataContractSerializer serializer = new DataContractSerializer(fSettings.GetType());
 
                         fSettings = (object)serializer.ReadObject(fileStream);
-
-                        fileStream.Flush();
-                        fileStream.Close();
-                        fileStream.Dispose();
                     }
                 }
             }
