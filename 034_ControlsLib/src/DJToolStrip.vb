@@ -457,8 +457,9 @@ Public Class DJToolStrip
                 End If
             End If
         Catch ex As Exception
-            ' Errors are only written to the console; the click is otherwise dropped.
+            ' Errors are written to the console and shown to the user.
             Console.WriteLine(ex.Message)
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
     Private Sub MenuItemToolTipChanged(sender As Object, e As EventArgs)
@@ -492,7 +493,7 @@ Public Class DJToolStrip
             For Each item As BarItem In mBarManager.Items
                 If item.Tag IsNot Nothing AndAlso sender Is item.Tag Then
                     If TypeOf sender Is ToolStripButton Then
-                        If CType(sender, ToolStripButton).Visible Then
+                        If CType(sender, ToolStripButton).Available Then
                             item.Visibility = BarItemVisibility.Always
                         Else
                             item.Visibility = BarItemVisibility.Never
