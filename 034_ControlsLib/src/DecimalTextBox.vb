@@ -49,7 +49,9 @@ Partial Public Class DecimalTextBox
                         End If
                     End If
                 End If
-            ElseIf CStr(e.KeyChar) = "-" And Me.mAllowNegative Then
+            ElseIf CStr(e.KeyChar) = "-" And Me.mAllowNegative And (MyBase.SelectionStart = 0 Or MyBase.SelectionStart + MyBase.SelectionLength = Me.Text.Length) Then
+                ' A minus goes in only before or after the number, never inside it: CDec reads "12-" as
+                ' -12, but "1-2" is no number.
                 If Not Me.Text.Contains("-") Then
                     Exit Sub
                 Else
