@@ -27,7 +27,9 @@ Public Class CompiledTypeResult
         ' Each property is read from the row column with the same name. The row needs a column for
         ' every property, holding a value the property type accepts.
         For Each prop As PropertyInfo In mProperties
-            prop.SetValue(result, row(prop.Name))
+            If Not row.IsNull(prop.Name) Then
+                prop.SetValue(result, row(prop.Name))
+            End If
         Next
 
         Return result
