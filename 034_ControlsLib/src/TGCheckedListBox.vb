@@ -80,14 +80,20 @@ Public Class TGCheckedListBox
     End Function
 
     ''' <summary>
-    ''' Assigning a collection does not copy its current items into the visible list; only later
-    ''' changes are mirrored.
+    ''' Assigning a collection replaces the visible list with its current items; later changes
+    ''' are mirrored.
     ''' </summary>
     Private WithEvents mItems As ObservableCLBRangeCollection(Of Object)
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Content)>
     Public Property Items As ObservableCLBRangeCollection(Of Object)
         Set(value As ObservableCLBRangeCollection(Of Object))
+            MyBase.Items.Clear()
             mItems = value
+            If mItems IsNot Nothing Then
+                For i As Integer = 0 To mItems.Count - 1
+                    MyBase.Items.Add(mItems(i), mItems.GetItemChecked(i))
+                Next
+            End If
         End Set
         Get
             If mItems Is Nothing Then
@@ -125,6 +131,7 @@ Public Class TGCheckedListBox
     End Sub
     Private Sub TGCheckedListBox_ItemCheck(sender As Object, e As DevExpress.XtraEditors.Controls.ItemCheckEventArgs) Handles MyBase.ItemCheck
         ' An indeterminate state is stored as unchecked.
+        Dim prevState As CheckState = If(mItems.GetItemChecked(e.Index), CheckState.Checked, CheckState.Unchecked)
         Select Case e.State
             Case CheckState.Unchecked
                 mItems.SetItemChecked(e.Index, False)
@@ -133,7 +140,7 @@ Public Class TGCheckedListBox
             Case Else
                 mItems.SetItemChecked(e.Index, False)
         End Select
-        Dim temp As System.Windows.Forms.ItemCheckEventArgs = New System.Windows.Forms.ItemCheckEventArgs(e.Index, e.State, Not e.State)
+        Dim temp As System.Windows.Forms.ItemCheckEventArgs = New System.Windows.Forms.ItemCheckEventArgs(e.Index, e.State, prevState)
         RaiseEvent ItemCheck(sender, temp)
     End Sub
     Public Overrides Property SelectedItem As Object
