@@ -414,7 +414,7 @@ Public Class APTransaction
 
                                 SQL = "EXEC UpdateLineItemWithGLTransID " & xNullFunctions.iNull(lGLEntry.SourceID) & ", " & xNullFunctions.iNull(lTransaction.TokenID)
 
-                                lDT.ExecuteSQL(SQL, eMsg)
+                                If Not lDT.ExecuteSQL(SQL, eMsg) Then Return False
 
                             End If
 
@@ -638,7 +638,7 @@ Public Class APTransaction
                             ' when the invoice posted.
                             SQL = "EXEC ReverseLineItemGLTransID " & xNullFunctions.iNull(lGLEntry.SourceID)
 
-                            lDT.ExecuteSQL(SQL, eMsg)
+                            If Not lDT.ExecuteSQL(SQL, eMsg) Then Return False
 
                         End If
 
