@@ -99,12 +99,13 @@ Partial Public Class AccountPaymentCollection
                 Dim strError As String = ""
                 Dim strSQL As String = ""
                 strSQL = "EXEC " & "GetAccountInfoWithBalance " & xNullFunctions.iNull(mClientID) & ", " & xNullFunctions.iNull(mAccountID1)
-                lDT.SelectFill(strSQL, "AI", dsAI, strError)
-                For Each drAI As DataRow In dsAI.Tables("AI").Rows
-                    mAccountName = xNullFunctions.sNull(drAI.Item("AccountName"))
-                    mAccountBalance = xNullFunctions.decNull(drAI.Item("AccountBalance"))
-                    Exit For
-                Next
+                If lDT.SelectFill(strSQL, "AI", dsAI, strError) Then
+                    For Each drAI As DataRow In dsAI.Tables("AI").Rows
+                        mAccountName = xNullFunctions.sNull(drAI.Item("AccountName"))
+                        mAccountBalance = xNullFunctions.decNull(drAI.Item("AccountBalance"))
+                        Exit For
+                    Next
+                End If
             End If
             Return mAccountName
         End Get
@@ -118,12 +119,13 @@ Partial Public Class AccountPaymentCollection
                 Dim strError As String = ""
                 Dim strSQL As String = ""
                 strSQL = "EXEC " & "GetAccountInfoWithBalance " & xNullFunctions.iNull(mClientID) & ", " & xNullFunctions.iNull(mAccountID1)
-                lDT.SelectFill(strSQL, "AI", dsAI, strError)
-                For Each drAI As DataRow In dsAI.Tables("AI").Rows
-                    mAccountName = xNullFunctions.sNull(drAI.Item("AccountName"))
-                    mAccountBalance = xNullFunctions.decNull(drAI.Item("AccountBalance"))
-                    Exit For
-                Next
+                If lDT.SelectFill(strSQL, "AI", dsAI, strError) Then
+                    For Each drAI As DataRow In dsAI.Tables("AI").Rows
+                        mAccountName = xNullFunctions.sNull(drAI.Item("AccountName"))
+                        mAccountBalance = xNullFunctions.decNull(drAI.Item("AccountBalance"))
+                        Exit For
+                    Next
+                End If
             End If
             Return mAccountBalance
         End Get
@@ -135,12 +137,13 @@ Partial Public Class AccountPaymentCollection
                 Dim strError As String = ""
                 Dim strSQL As String = ""
                 strSQL = "EXEC LoadBankFromAccountID " & xNullFunctions.iNull(mAccountID1)
-                lDT.SelectFill(strSQL, "B", dsB, strError)
                 ' First row only. With no rows, Bank returns Nothing and later reads query again.
-                For Each dr As DataRow In dsB.Tables("B").Rows
-                    mBank = New Common_Objects.Bank(dr)
-                    Exit For
-                Next
+                If lDT.SelectFill(strSQL, "B", dsB, strError) Then
+                    For Each dr As DataRow In dsB.Tables("B").Rows
+                        mBank = New Common_Objects.Bank(dr)
+                        Exit For
+                    Next
+                End If
             End If
             Return mBank
         End Get
