@@ -65,11 +65,12 @@ Public Class ClientAccountCollection
                 Dim strSQL As String = ""
                 strSQL = "EXEC LoadClient " & xNullFunctions.iNull(mClientID, 1, True)
 
-                lDT.SelectFill(strSQL, "C", ds, strErrorMessage)
-                For Each dr As DataRow In ds.Tables("C").Rows
-                    mClient = New Common_Objects.Client(dr, lDT.ConnectionString, lDT.URL, lDT.ConnectionType, mUserID, False)
-                    Exit For
-                Next
+                If lDT.SelectFill(strSQL, "C", ds, strErrorMessage) Then
+                    For Each dr As DataRow In ds.Tables("C").Rows
+                        mClient = New Common_Objects.Client(dr, lDT.ConnectionString, lDT.URL, lDT.ConnectionType, mUserID, False)
+                        Exit For
+                    Next
+                End If
             End If
             Return mClient
         End Get
