@@ -1266,10 +1266,10 @@ Public Class Invoice
                                     BuildParam.BuildParam(OleDbType.Integer, InvoiceActionTypes.Add, "@ActionType", ParameterDirection.Input),
                                     BuildParam.BuildParam(OleDbType.Date, PostingDate, "@ActionDate", ParameterDirection.Input),
                                     BuildParam.BuildParam(OleDbType.Integer, mUserID, "@UserID", ParameterDirection.Input)}.ToArray(GetType(OleDbParameter))
-                                ' A failed token write returns False at once. The rollback at
-                                ' the end of Save does not run. Pending approvals, workflow
+                                ' A failed token write marks the save as failed. The rollback
+                                ' at the end of Save then runs, and pending approvals, workflow
                                 ' actions, notes, documents and overrides are not saved.
-                                If Globals.DT.ExecuteSP("[WriteTokenIDToInvoice]", vcParams, eMsg) = False Then Return False
+                                If Globals.DT.ExecuteSP("[WriteTokenIDToInvoice]", vcParams, eMsg) = False Then bOK = False
                             End If
                         ElseIf bPost And Not li.VendorCreditLineItemApplication.CreditMemo.PostedToGL Then
                             With li.VendorCreditLineItemApplication.CreditMemo
@@ -1289,9 +1289,9 @@ Public Class Invoice
                                             BuildParam.BuildParam(OleDbType.Integer, InvoiceActionTypes.Add, "@ActionType", ParameterDirection.Input),
                                             BuildParam.BuildParam(OleDbType.Date, PostingDate, "@ActionDate", ParameterDirection.Input),
                                             BuildParam.BuildParam(OleDbType.Integer, mUserID, "@UserID", ParameterDirection.Input)}.ToArray(GetType(OleDbParameter))
-                                    ' The early return here has the same effect as the one
+                                    ' A failed token write here has the same effect as the one
                                     ' above.
-                                    If Globals.DT.ExecuteSP("[WriteTokenIDToInvoice]", vdParams, eMsg) = False Then Return False
+                                    If Globals.DT.ExecuteSP("[WriteTokenIDToInvoice]", vdParams, eMsg) = False Then bOK = False
                                 End If
                             End With
                         ElseIf Not bPost And li.VendorCreditLineItemApplication.CreditMemo.Amount <> li.Amount Then
@@ -1512,7 +1512,7 @@ Public Class Invoice
         End If
 
         ' Rollback runs only when something failed and at least one insert was tracked.
-        ' Failures that return early (SaveInvoice, token writes) never reach this point.
+        ' A SaveInvoice failure returns early and never reaches this point.
         If bOK = False AndAlso ocoth IsNot Nothing AndAlso ocoth.Count > 0 Then
             ' Undoes only the inserts tracked in this Save.
             ocoth.Rollback()
@@ -1724,7 +1724,7 @@ lExit:
     ''' <summary>
     ''' Voids the invoice and its GL entries, payments, vendor credit applications and any
     ''' refund AR entry, using pd as the void date. Returns True at once when the invoice is
-    ''' already voided. The result of Save is not checked here.
+    ''' already voided. Returns False if Save fails.
     ''' </summary>
     Public Function Void(ByVal pd As Date, ByVal reason As String, ByRef eMsg As String) As Boolean
         Dim sSQL As String = ""
@@ -1807,7 +1807,7 @@ lExit:
         mVoided = True
 
         '--SAVE THE MODIFIED OBJECT
-        Me.Save(eMsg)
+        If Me.Save(eMsg) = False Then Return False
 
         '---NOW CLEAR OUT VENDOR CREDIT APPLICATIONS
         spParams = New ArrayList From {
