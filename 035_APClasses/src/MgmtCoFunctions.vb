@@ -32,7 +32,9 @@ Public Class MgmtCoFunctions
             If iPostingLimitDays = 0 Then
                 'Load from db
                 dt = New DataSet
+                erMsg = ""
                 Common_Objects.Globals.DT.SelectScalarInteger("[LoadMgmtCoPostingLimitDays]", iPostingLimitDays, erMsg)
+                If Not String.IsNullOrEmpty(erMsg) Then Return False
             End If
 
             ' A limit of 0 or less switches the check off, and the method returns True.
@@ -89,6 +91,7 @@ Public Class MgmtCoFunctions
                         If bIsApAdmin Then
                             If MessageBox.Show(erMsg2, "Posting Day Limit", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                                 'Continue
+                                bClickedYes = True
                             Else
                                 erMsg = "Action cancelled by user."
                                 Return False
@@ -129,7 +132,9 @@ Public Class MgmtCoFunctions
 
             'Load from db
             dt = New DataSet
+            erMsg = ""
             Common_Objects.Globals.DT.SelectScalarInteger("[LoadMgmtCoPostingLimitDays]", iPostingLimitDays, erMsg)
+            If Not String.IsNullOrEmpty(erMsg) Then Return False
 
             If iPostingLimitDays > 0 Then
                 bIsApAdmin = False
@@ -175,6 +180,7 @@ Public Class MgmtCoFunctions
                         If bIsApAdmin Then
                             If MessageBox.Show(erMsg2, "Posting Day Limit", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                                 'Continue
+                                bClickedYes = True
                             Else
                                 ' Example: a returntext of "Void" gives "Void cancelled by user."
                                 erMsg = returntext & " cancelled by user."
