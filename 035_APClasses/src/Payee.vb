@@ -148,7 +148,7 @@ Partial Public Class Payee
             ' payee.
             sSQL = "SELECT COUNT(*) FROM Invoices i WHERE PayeeID = " & xNullFunctions.iNull(mPayeeID, 1, True) & " AND PayeeType = 99 AND IsDeleted = 0 AND Voided = 0"
             Dim iCount As Integer = 0
-            lDT.SelectScalarInteger(sSQL, iCount, "")
+            If Not lDT.SelectScalarInteger(sSQL, iCount, "") Then Return False
             ' A single open invoice is enough to block deletion.
             If iCount > 0 Then
                 Return False
