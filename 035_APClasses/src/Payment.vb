@@ -690,10 +690,8 @@ Partial Public Class Payment
       Dim SQL As String = ""
       SQL = "EXEC DeleteObject " & Enums.ObjectTypes.AppliedPayment & ", " &
             iNull(mPaymentID, 1, True) & ", " & iNull(mUserID, 1, True)
-      ' The command result is not checked. True is returned even on failure, with any error text
-      ' left in eMsg.
-      lDT.ExecuteSQL(SQL, eMsg, Nothing)
-      Return True
+      ' The command result is returned. On failure any error text is left in eMsg.
+      Return lDT.ExecuteSQL(SQL, eMsg, Nothing)
     Catch ex As Exception
       MethodTimeLogger.Fault(GetType(Payment).GetMethod("Delete", New Type() {GetType(String).MakeByRefType}), ex)
       Throw
