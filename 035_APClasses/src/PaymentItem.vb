@@ -112,7 +112,7 @@ Public Class PaymentItem
     ''' Default property. Nets the invoice balances into one payment amount and changes the invoices
     ''' it reads. When an invoice, usually a credit, would take the running total below zero, its
     ''' RemainingBalance and InvoiceAmount are cut to the negated total so it cancels the total
-    ''' exactly. The loop stops as soon as the total is zero, and later invoices are left unchanged.
+    ''' exactly. Later invoices are still counted after the total reaches zero.
     ''' </summary>
     Default ReadOnly Property Amount(ByVal bSort As Boolean) As Decimal
         Get
@@ -131,7 +131,7 @@ Public Class PaymentItem
             For Each lInvoice As Common_Objects.InvoiceViewerRecord In mInvoices
                 ' For example, balances 100, 40 and -200 give 100, then 140. The credit is cut to
                 ' -140 and the result is 0. A leading credit of -50 is set to 0, and a leading
-                ' zero balance ends the loop at once.
+                ' zero balance adds nothing.
                 If deAmount + lInvoice.RemainingBalance < 0 Then
                     lInvoice.RemainingBalance = deAmount * -1
                     lInvoice.InvoiceAmount = lInvoice.RemainingBalance
@@ -139,8 +139,6 @@ Public Class PaymentItem
                 Else
                     deAmount += lInvoice.RemainingBalance
                 End If
-
-                If deAmount = 0 Then Exit For
             Next
             Return deAmount
         End Get
@@ -156,9 +154,9 @@ Public Class PaymentItem
         LoggingService.MethodTimeLogger.Enter(GetType(PaymentItem).GetMethod("AddToInvoiceArray", New Type() {GetType(Common_Objects.InvoiceViewerRecord)}), "AP.Classes", New Object() {inv}, False)
         Dim s As Stopwatch = Stopwatch.StartNew()
         Try
-            ' An empty list is replaced here, so an empty list passed in through Invoices does not
-            ' receive the additions. If Invoices was set to Nothing, Count throws.
-            If mInvoices.Count = 0 Then
+            ' A new list is created only when Invoices was set to Nothing, so a list passed in
+            ' through Invoices receives the additions.
+            If mInvoices Is Nothing Then
                 mInvoices = New ArrayList
             End If
             mInvoices.Add(inv)
