@@ -39,6 +39,7 @@ Public Class Vendor1099
         mUserID = UserID
 
         mID = xNullFunctions.iNull(dr("ID"), 0, True)
+        mVendorID = xNullFunctions.iNull(dr("VendorID"), 0, True)
         mClientID = xNullFunctions.iNull(dr("ClientID"), 0, True)
         mClientName = xNullFunctions.sNull(dr("ClientName"), 0, True)
         mAmount = xNullFunctions.decNull(dr("Amount"), 0, True, Nothing)
