@@ -227,7 +227,10 @@ Public Class VendorContact
         Dim sSQL As String = ""
 
         sSQL = "EXEC DeleteObject " & AlmeVo.Enums.ObjectTypes.VendorContact & ", " & xNullFunctions.iNull(mVContactID, 1, True) & ", " & xNullFunctions.iNull(mUserID, 1, True)
-        lDT.ExecuteSQL(sSQL, eMsg, Nothing)
+        If Not lDT.ExecuteSQL(sSQL, eMsg, Nothing) Then
+            erMsg = eMsg
+            Return False
+        End If
         Return True
     End Function
 #End Region ' Public Methods
