@@ -170,6 +170,7 @@ Partial Public Class VendorNoteXXX
 
         'Deal with documents first
         Dim deleteDocs As New ArrayList
+        Dim bDocsOK As Boolean = True
         ' Documents are handled after the note is saved so a new note already has the NoteID they
         ' are linked to.
         For Each doc As DocumentXXX In Documents
@@ -178,19 +179,26 @@ Partial Public Class VendorNoteXXX
                     'Save doc
                     doc.ItemID = NoteID
                     doc.ItemType = Enums.ObjectTypes.Notes
-                    doc.Save(eMsg)
+                    If Not doc.Save(eMsg) Then bDocsOK = False
                     State = 0
                 Case Enums.ObjectStates.Deleted
                     'Remove from doc collection.
                     'removing from collection of in the for... loop causes an error
-                    doc.Delete(eMsg)
-                    deleteDocs.Add(doc)
+                    If doc.Delete(eMsg) Then
+                        deleteDocs.Add(doc)
+                    Else
+                        bDocsOK = False
+                    End If
             End Select
         Next
 
         For Each delDoc As DocumentXXX In deleteDocs
             Documents.Remove(delDoc)
         Next
+
+        If Not bDocsOK Then
+            Return False
+        End If
 
         ' By this point the note and its documents are saved, so a False result here does not undo
         ' them.
@@ -258,7 +266,9 @@ Partial Public Class VendorNoteXXX
         'Mark note as deleted.
         sSQL = "EXEC DeleteObject " & iNull(Enums.ObjectTypes.Notes, 1) & ", " & iNull(NoteID, 1) & ", " & iNull(mUserID, 1)
         ' DeleteObject is passed the object type, the note ID and the acting user.
-        lDT.ExecuteSQL(sSQL, eMsg)
+        If Not lDT.ExecuteSQL(sSQL, eMsg) Then
+            Return False
+        End If
         State = 0
 
         Return True
