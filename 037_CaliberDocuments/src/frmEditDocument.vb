@@ -130,12 +130,13 @@ Public Class frmEditDocument
         End Select
 
         mCurDoc.DocPath = DocumentPath
-        ' Keeps the text after the last dot, so "report.v2.pdf" gives "pdf". If no file was
+        ' Keeps the text after the last dot of the file name, so "report.v2.pdf" gives "pdf". If no file was
         ' picked, DocPath is empty and so is Extension.
-        mCurDoc.Extension = mCurDoc.DocPath.Substring(mCurDoc.DocPath.LastIndexOf(".") + 1)
+        mCurDoc.Extension = IO.Path.GetExtension(mCurDoc.DocPath).TrimStart("."c)
 
         ' save properties
         btnSave.PerformClick()
+        If Me.DialogResult <> System.Windows.Forms.DialogResult.OK Then Return
 
         ' The Save handler run just above has already put the title, portal flag and folder on the
         ' document before it is uploaded.
@@ -145,6 +146,7 @@ Public Class frmEditDocument
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Else
             MsgBox("Document failed to upload properly.  The error message was:  " & msg, MsgBoxStyle.Exclamation, "Upload Failed")
+            Me.DialogResult = System.Windows.Forms.DialogResult.None
         End If
     End Sub
 
@@ -154,12 +156,13 @@ Public Class frmEditDocument
 
     Private Sub btnFolder_Click(sender As Object, e As EventArgs) Handles btnFolder.Click
 
-        Dim frm As New frmSelectClientWebDocumentFolder(ClientID, mCurDoc.WebCategoryID, False)
+        Using frm As New frmSelectClientWebDocumentFolder(ClientID, mCurDoc.WebCategoryID, False)
         If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             ' Each tree node's Tag holds a DataRow with a CategoryID column.
             mWebCategoryID = CInt(CType(frm.tvMain.SelectedNode.Tag, System.Data.DataRow)("CategoryID"))
             txtFolder.Text = CommonFunctions.GetWebDocFolder(mWebCategoryID)
         End If
+        End Using
 
     End Sub
 
