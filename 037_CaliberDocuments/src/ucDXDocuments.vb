@@ -373,6 +373,8 @@ Public Class ucDXDocuments
 
                             Catch ex As System.IO.IOException
 
+                                If Not Dest.EndsWith("_tmp." & doc.Extension) Then Dest = Dest.Insert(Dest.LastIndexOf("."), "_tmp")
+
                                 tstDest = Dest.Replace("_tmp." & doc.Extension, "(" & mstrDocDest.ToString & ")_tmp." & doc.Extension)
 
                                 mstrDocDest = mstrDocDest + 1
@@ -435,7 +437,7 @@ Public Class ucDXDocuments
                     doc.AddedBy = _User.FirstName & " " & _User.LastName
                     doc.DocTitle = fn
                     doc.DocPath = path
-                    doc.Extension = path.Substring(path.LastIndexOf(".") + 1)
+                    doc.Extension = System.IO.Path.GetExtension(path).TrimStart("."c)
                     doc.State = Enums.ObjectStates.Added
                     doc.ItemID = _ItemID
                     doc.ItemType = _ItemType
@@ -605,7 +607,7 @@ Public Class ucDXDocuments
                             trycount += 1
                         End While
                         If System.IO.File.Exists(ofname) Then
-                            Dim stream As System.IO.FileStream = New System.IO.FileStream(ofname, System.IO.FileMode.Open)
+                            Dim stream As System.IO.FileStream = New System.IO.FileStream(ofname, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.ReadWrite)
                             Dim data As Byte() = New Byte(stream.Length - 1) {}
                             stream.Read(data, 0, data.Length)
                             tmpfs = New System.IO.MemoryStream()
@@ -759,7 +761,7 @@ Public Class ucDXDocuments
                             trycount += 1
                         End While
                         If System.IO.File.Exists(ofname) Then
-                            Dim stream As System.IO.FileStream = New System.IO.FileStream(ofname, System.IO.FileMode.Open)
+                            Dim stream As System.IO.FileStream = New System.IO.FileStream(ofname, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.ReadWrite)
                             Dim data As Byte() = New Byte(stream.Length - 1) {}
                             stream.Read(data, 0, data.Length)
                             tmpfs = New System.IO.MemoryStream()
@@ -1151,6 +1153,8 @@ Public Class ucDXDocuments
                                 Dest = tstDest
 
                             Catch ex As System.IO.IOException
+
+                                If Not Dest.EndsWith("_tmp." & Doc.Extension) Then Dest = Dest.Insert(Dest.LastIndexOf("."), "_tmp")
 
                                 tstDest = Dest.Replace("_tmp." & Doc.Extension, "(" & mstrDocDest.ToString & ")_tmp." & Doc.Extension)
 
