@@ -128,13 +128,17 @@ Public Class Integration
             Dim ms As System.IO.MemoryStream = New System.IO.MemoryStream()
             frontImage = Nothing
             backImage = Nothing
-            ms.Write(i.File, 0, i.File.Length - 1)
+            ms.Write(i.File, 0, i.File.Length)
             frontImage = New System.Drawing.Bitmap(ms)
 
             i = r.File(id, CheckSide.Back)
-            ms = New System.IO.MemoryStream()
-            ms.Write(i.File, 0, i.File.Length - 1)
-            backImage = New System.Drawing.Bitmap(ms)
+            If i.Succeeded AndAlso i.File IsNot Nothing Then
+                ms = New System.IO.MemoryStream()
+                ms.Write(i.File, 0, i.File.Length)
+                backImage = New System.Drawing.Bitmap(ms)
+            Else
+                MsgBox("Check image could not be located (id=" & id & "). This is most likely because the source was an ePayment or PayLease payment where no check image exists.", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Image Not Found")
+            End If
 
             ms.Close()  'this closes the stream to prevent enumerable errors so you can open and close an image more than once
             ms.Dispose()
@@ -190,12 +194,12 @@ Public Class Integration
                             Dim ms As System.IO.MemoryStream = New System.IO.MemoryStream()
                             frontBmp = Nothing
                             backBmp = Nothing
-                            ms.Write(i.File, 0, i.File.Length - 1)
+                            ms.Write(i.File, 0, i.File.Length)
                             frontBmp = New System.Drawing.Bitmap(ms)
 
                             i = r.File(id, CheckSide.Back)
                             ms = New System.IO.MemoryStream()
-                            ms.Write(i.File, 0, i.File.Length - 1)
+                            ms.Write(i.File, 0, i.File.Length)
                             backBmp = New System.Drawing.Bitmap(ms)
 
                             ms.Close()  'this closes the stream to prevent enumerable errors so you can open and close an image more than once
@@ -252,12 +256,12 @@ Public Class Integration
                                     Dim ms As System.IO.MemoryStream = New System.IO.MemoryStream()
                                     frontBmp = Nothing
                                     backBmp = Nothing
-                                    ms.Write(i.File, 0, i.File.Length - 1)
+                                    ms.Write(i.File, 0, i.File.Length)
                                     frontBmp = New System.Drawing.Bitmap(ms)
 
                                     i = r.File(c.CheckID, CheckSide.Back)
                                     ms = New System.IO.MemoryStream()
-                                    ms.Write(i.File, 0, i.File.Length - 1)
+                                    ms.Write(i.File, 0, i.File.Length)
                                     backBmp = New System.Drawing.Bitmap(ms)
 
                                     ms.Close()  'this closes the stream to prevent enumerable errors so you can open and close an image more than once
@@ -298,6 +302,7 @@ Public Class Integration
         Catch ex As Exception
             ' Any failure, including missing or short args for AP, ends here as a message box and
             ' is not rethrown.
+            RaiseEvent CancelWaitThread()
             MsgBox("An unexpected error happened while retrieving the check image from Northwind Savings (id=" & id & "). Please try again later. Error: " & ex.Message, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Error")
         End Try
     End Sub
@@ -316,16 +321,22 @@ Public Class Integration
             backBmp = Nothing
 
             Dim aImage As ResourceFileResult(Of LockboxCheck) = r.File(i, CheckSide.Front)
-            ms = New System.IO.MemoryStream()
-            ms.Write(aImage.File, 0, aImage.File.Length - 1)
-            frontBmp = New System.Drawing.Bitmap(ms)
+            If aImage.Succeeded AndAlso aImage.File IsNot Nothing Then
+                ms = New System.IO.MemoryStream()
+                ms.Write(aImage.File, 0, aImage.File.Length)
+                frontBmp = New System.Drawing.Bitmap(ms)
+            End If
 
             aImage = r.File(i, CheckSide.Back)
-            ms = New System.IO.MemoryStream()
-            ms.Write(aImage.File, 0, aImage.File.Length - 1)
-            backBmp = New System.Drawing.Bitmap(ms)
+            If aImage.Succeeded AndAlso aImage.File IsNot Nothing Then
+                ms = New System.IO.MemoryStream()
+                ms.Write(aImage.File, 0, aImage.File.Length)
+                backBmp = New System.Drawing.Bitmap(ms)
+            End If
 
-            l.Add(New CheckImage(frontBmp, backBmp))
+            If frontBmp IsNot Nothing And backBmp IsNot Nothing Then
+                l.Add(New CheckImage(frontBmp, backBmp))
+            End If
 
             ms.Close()  'this closes the stream to prevent enumerable errors so you can open and close an image more than once
             ms.Dispose()
@@ -507,13 +518,14 @@ Public Class Integration
                     Dim idx As Integer = 0
                     ' If writing fails (for instance when a copy with that name is still open),
                     ' the write is retried with a numeric suffix: statement_42.pdf, then
-                    ' statement_42_1.pdf, statement_42_2.pdf. The loop ends only when a write
-                    ' succeeds.
+                    ' statement_42_1.pdf, statement_42_2.pdf. The loop ends when a write
+                    ' succeeds; with no file data or no temp folder the error is rethrown.
                     Do
                         success = True
                         Try
                             System.IO.File.WriteAllBytes(targetStatementFile, sr.File)
                         Catch ex As Exception
+                            If sr.File Is Nothing OrElse Not System.IO.Directory.Exists(settingsPath & "temp") Then Throw
                             idx += 1
                             targetStatementFile = settingsPath & "temp\statement_" & s.StatementID & "_" & idx & ".pdf"
                             success = False
@@ -568,6 +580,7 @@ Public Class Integration
                         Try
                             System.IO.File.WriteAllBytes(targetStatementFile, sr.File)
                         Catch ex As Exception
+                            If sr.File Is Nothing OrElse Not System.IO.Directory.Exists(settingsPath & "temp") Then Throw
                             idx += 1
                             targetStatementFile = settingsPath & "temp\statement_" & latestStatement.StatementID & "_" & idx & ".pdf"
                             success = False
@@ -1042,8 +1055,8 @@ Public Class Integration
     'Added 5/7/2018
     Public Function ReadyToRun(resourceName As String, LastRunDate As Date, ByRef eMsg As String) As Boolean
         Try
-            Dim listBatch = FindBatch(LastRunDate, eMsg)
             eMsg = ""
+            Dim listBatch = FindBatch(LastRunDate, eMsg)
             If listBatch IsNot Nothing Then
                 For Each b As Batch In listBatch
 
@@ -1211,10 +1224,10 @@ Public Class Integration
             Dim r As AttributeDataResource = New AttributeDataResource(mAPIConfig)
             Dim l As ResourceListResult(Of AttributeData)
             ' A zero account number or batch ID is sent as Nothing, meaning no filter.
-            Dim sActNum As String = IIf(AccountNumber = 0, Nothing, AccountNumber)
-            Dim sBatchID As String = IIf(BatchID = 0, Nothing, BatchID)
+            Dim sActNum As Decimal? = IIf(AccountNumber = 0, Nothing, AccountNumber)
+            Dim sBatchID As Long? = IIf(BatchID = 0, Nothing, BatchID)
             If StartDate = Nothing And EndDate = Nothing Then
-                l = r.Find(Nothing, Nothing,,, Nothing, Nothing, Nothing, BatchID)
+                l = r.Find(AttributeDataType, AttributeDataSource,,, Nothing, sActNum, Nothing, sBatchID)
             ElseIf StartDate = Nothing Then
                 l = r.Find(AttributeDataType, AttributeDataSource, CDate(New Date(2000, 1, 1)), EndDate, Nothing, sActNum, Nothing, sBatchID)
             ElseIf EndDate = Nothing Then
