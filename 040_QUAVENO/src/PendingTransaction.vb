@@ -107,8 +107,8 @@ Public Class PendingTransaction
     Sub New(pt As TALBERO.DataVault.Sdk.PendingTransaction)
         mAccountNumber = CStr(pt.AccountNumber)
         mAccountType = pt.AccountType
-        ' Conversion throws if the check number has no value or falls outside Int32 range.
-        mCheckNumber = Convert.ToInt32(pt.CheckNumber.Value)
+        ' A check number with no value reads as 0; conversion throws if it falls outside Int32 range.
+        mCheckNumber = Convert.ToInt32(pt.CheckNumber.GetValueOrDefault())
         mCurrentBalance = pt.CurrentBalance
         mSourceID = pt.SourceID
         ' CInt throws OverflowException for values outside Int32 range.
