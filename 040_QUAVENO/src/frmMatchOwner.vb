@@ -141,17 +141,23 @@ Public Class frmMatchOwner
         End If
         Dim str As New MemoryStream()
         str.Write(fileresourceF.File, 0, fileresourceF.File.Length)
-        frontImage = New Bitmap(str)
+        Using tmpF As New Bitmap(str)
+            frontImage = New Bitmap(tmpF)
+        End Using
         str.Close()
         str.Dispose()
 
         fileresourceF = resource.File(lr.LockboxID, CheckSide.Back)
-        str = New MemoryStream()
-        str.Write(fileresourceF.File, 0, fileresourceF.File.Length)
-        backImage = New Bitmap(str)
+        If fileresourceF IsNot Nothing AndAlso fileresourceF.File IsNot Nothing Then
+            str = New MemoryStream()
+            str.Write(fileresourceF.File, 0, fileresourceF.File.Length)
+            Using tmpB As New Bitmap(str)
+                backImage = New Bitmap(tmpB)
+            End Using
 
-        str.Close()
-        str.Dispose()
+            str.Close()
+            str.Dispose()
+        End If
 
         amountsMatch = True
         origAmount = 0
