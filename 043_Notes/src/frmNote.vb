@@ -131,9 +131,14 @@ Public Class frmNote
         If nID > 0 Then
             sSQL = "EXEC LoadNote " & iNull(nID, 1, True)
             DT.SelectFill(sSQL, "N", ds, sErr)
-            For Each dr As DataRow In ds.Tables("N").Rows
-                curNote = New CommonClasses.Note(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr), dr)
-            Next
+            If sErr <> "" OrElse ds.Tables("N") Is Nothing Then
+                MsgBox(sErr, MsgBoxStyle.Exclamation, gBrandName)
+                bIsReadOnly = True
+            Else
+                For Each dr As DataRow In ds.Tables("N").Rows
+                    curNote = New CommonClasses.Note(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr), dr)
+                Next
+            End If
         End If
         'Give it a new note if it is nothing.
         If curNote Is Nothing Then
@@ -175,8 +180,8 @@ Public Class frmNote
             chkRecurring.Checked = False
         Else
             ' Only the direct-save mode looks up the client and the title. If the lookup fails,
-            ' the method returns before the fields, the read-only state and the documents are
-            ' filled.
+            ' the form is made read-only and the method returns before the fields and the
+            ' documents are filled.
             If btnOpenSource.Visible = True Then
                 'Pull back open items and get the ClientID
                 Dim sSQL As String = ""
@@ -188,6 +193,7 @@ Public Class frmNote
                                   }).ToArray(GetType(OleDbParameter))
                 If Not DT.ExecuteSPFill("[GetNoteInfo]", cParams, "info", ds, sErr) Then
                     MsgBox(sErr, MsgBoxStyle.Exclamation, gBrandName)
+                    Call SetReadOnly(False)
                     Return
                 End If
                 Dim iClientID As Integer = 0
@@ -299,7 +305,11 @@ Public Class frmNote
             If MsgBox("Are you sure you want to delete '" & CType(cboCategories.SelectedItem, Common_Objects.ListItem).Text & "' from this list?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Confirm Delete") = MsgBoxResult.Yes Then
                 sSQL = "EXEC DeleteObject " & iNull(Enums.ObjectTypes.NoteCategory, 1, True) & ", " & iNull(citem.Value, 1, True) & ", " & iNull(gUsr.RefID, 1, True)
                 DT.ExecuteSQL(sSQL, sErr, Nothing)
-                cboCategories.Items.Remove(citem)
+                If sErr <> "" Then
+                    MsgBox(sErr, MsgBoxStyle.Exclamation, gBrandName)
+                Else
+                    cboCategories.Items.Remove(citem)
+                End If
             End If
         End If
         ' Reset whether or not anything was deleted, so the next close of the list does not delete
@@ -387,7 +397,9 @@ Public Class frmNote
                 If .Save(sErr, mClientID) Then
                     For Each doc As CommonClasses.Document In curNote.Documents
                         doc.ItemID = .NoteID
+                        sErr = ""
                         doc.Save(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr), sErr)
+                        If sErr <> "" Then MsgBox(sErr, MsgBoxStyle.Exclamation, "Save Error")
                     Next
                 Else
                     MsgBox(sErr, MsgBoxStyle.Exclamation, "Save Error")
@@ -402,9 +414,9 @@ Public Class frmNote
     End Sub
 
     Private Sub cboCategories_DropDownClosed(ByVal sender As Object, ByVal e As EventArgs) Handles cboCategories.DropDownClosed
-        ' Holding Ctrl while the category list closes deletes the selected category after
-        ' confirmation. KeyDown sets the flag and KeyUp clears it.
-        If bCTRLPressed Then
+        ' Holding Ctrl while the category list closes lets an administrator delete the selected
+        ' category after confirmation. KeyDown sets the flag and KeyUp clears it.
+        If bCTRLPressed AndAlso gUsr.CheckRoleProperty("Administrator") Then
             If cboCategories.SelectedItem IsNot Nothing Then
                 DeleteListItem()
             End If
@@ -449,6 +461,11 @@ Public Class frmNote
                     citem.Text = sNewCat
                     sSQL = "EXEC SaveNoteCategory " & iNull(mNoteType, 1, True) & ", " & sNull(sNewCat, 1, True)
                     DT.SelectScalarInteger(sSQL, citem.Value, sErr)
+                    If sErr <> "" OrElse citem.Value = 0 Then
+                        MsgBox(sErr, MsgBoxStyle.Exclamation, "Save Error")
+                        cboCategories.SelectedIndex = -1
+                        Exit Sub
+                    End If
                     ' Stops before the trailing "<Add New>" and inserts ahead of the first
                     ' existing name that sorts after the new one. For example, Billing, Legal,
                     ' <Add New> plus "Insurance" puts it at index 1. With no larger name it goes
@@ -548,6 +565,7 @@ Public Class frmNote
                 mNotifyDate = frm.AlertDate
             End If
         End If
+        frm.Dispose()
     End Sub
 
     Private Sub btnSetReminder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetReminder.Click
@@ -556,6 +574,7 @@ Public Class frmNote
             bReminder = True
             mReminderDate = frm.Reminder
         End If
+        frm.Dispose()
     End Sub
 
     Private Sub btnOpenSource_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOpenSource.Click
@@ -642,11 +661,13 @@ Public Class frmNote
     Private Sub btnHelpNotify_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHelpNotify.Click
         Dim f As New frmTTMsg("Send an alert to notify other users that this note has been placed on an item. An alert will only be displayed to the other user if they have permission to view the client this note is regarding.")
         f.ShowDialog()
+        f.Dispose()
     End Sub
 
     Private Sub btnHelpReminder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHelpReminder.Click
         Dim f As New frmTTMsg("This will allow you to set a reminder for yourself so that you will remember to come back and view this item again at a specified time.")
         f.ShowDialog()
+        f.Dispose()
     End Sub
 
     Private Sub cboVisibleTo_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboVisibleTo.SelectedIndexChanged
