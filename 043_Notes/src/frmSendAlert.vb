@@ -52,11 +52,12 @@ Public Class frmSendAlert
     ''' </summary>
     Private Function SetDateTime(ByRef erMsg As String) As Boolean
         Try
-            Dim dlg As New Common_Objects.frmCalendarClock
-            If dlg.ShowDialog = Windows.Forms.DialogResult.OK Then
-                bDate = True
-                mDateTime = dlg.Reminder
-            End If
+            Using dlg As New Common_Objects.frmCalendarClock
+                If dlg.ShowDialog = Windows.Forms.DialogResult.OK Then
+                    bDate = True
+                    mDateTime = dlg.Reminder
+                End If
+            End Using
         Catch ex As Exception
             erMsg = ex.ToString
             Return False
