@@ -119,6 +119,8 @@ Public Class ucNotes
             For Each dr As DataRow In ds.Tables("Notes").Rows
                 Me.Notes.Add(New Note(New CaliberData.ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), dr))
             Next
+        Else
+            MsgBox(msg, MsgBoxStyle.Exclamation, "Notes")
         End If
     End Sub
 
@@ -129,6 +131,7 @@ Public Class ucNotes
 
             Dim frm As New frmNote(tmp, False, Me.mNoteType, False)
             frm.ShowDialog()
+            frm.Dispose()
         End If
 
 
@@ -150,6 +153,7 @@ Public Class ucNotes
 
             Me.gvMain.RefreshData()
         End If
+        frm.Dispose()
 
     End Sub
 
@@ -168,6 +172,7 @@ Public Class ucNotes
                 TriggerSomethingchanged()
 
             End If
+            frm.Dispose()
         End If
     End Sub
 
