@@ -60,7 +60,7 @@ Module Functions
                                 Case 2
                                     curVer = New Version(CInt(curVerParts(0)), CInt(curVerParts(1)))
                                 Case 1
-                                    curVer = New Version(CStr(CInt(curVerParts(0))))
+                                    curVer = New Version(CInt(curVerParts(0)), 0)
                             End Select
                             Return curVer
                         End If
@@ -136,7 +136,7 @@ Module Functions
                     Case 2
                         checkVer = New Version(CInt(curVerParts(0)), CInt(curVerParts(1)))
                     Case 1
-                        checkVer = New Version(CStr(CInt(curVerParts(0))))
+                        checkVer = New Version(CInt(curVerParts(0)), 0)
                 End Select
                 curVer = checkVer
             Else
