@@ -329,13 +329,15 @@ Public Class MigrateConfigFileSetting
                 ' was.
                 If gotem Then
                     Dim sw As New StreamWriter(sourcefilename)
-
-                    sw.Write(sb.ToString)
-
-                    sw.Dispose()
+                    Try
+                        sw.Write(sb.ToString)
+                    Finally
+                        sw.Dispose()
+                    End Try
                 End If
             Catch ex As Exception
-
+                ermsg = ex.Message
+                Return False
             End Try
         Catch ex As Exception
             ermsg = ex.Message
