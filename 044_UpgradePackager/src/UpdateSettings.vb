@@ -46,8 +46,11 @@ Public Class UpdateSettings
             ' FileMode.Create overwrites an existing file.
             Dim fstr As FileStream = New FileStream(file, FileMode.Create)
             Dim formatter As New BinaryFormatter()
-            formatter.Serialize(fstr, Me)
-            fstr.Close()
+            Try
+                formatter.Serialize(fstr, Me)
+            Finally
+                fstr.Close()
+            End Try
             fstr.Dispose()
             fstr = Nothing
         Catch ex As Exception
@@ -71,8 +74,11 @@ Public Class UpdateSettings
                 formatter.Binder = New SettingsBinder()
                 Dim tmpSettings As UpdateSettings
 
-                tmpSettings = DirectCast(formatter.Deserialize(fstr), UpdateSettings)
-                fstr.Close()
+                Try
+                    tmpSettings = DirectCast(formatter.Deserialize(fstr), UpdateSettings)
+                Finally
+                    fstr.Close()
+                End Try
                 fstr.Dispose()
                 fstr = Nothing
                 ' Only the loaded list is kept. It replaces the current list rather than merging
