@@ -150,7 +150,7 @@ Public Class ClientBillingRecord
         mClientID = xNullFunctions.iNull(dr("ClientID"))
         mBillingRecordID = xNullFunctions.iNull(dr("BillingRecordID"))
         mFrequency = xNullFunctions.iNull(dr("Frequency"))
-        mAmount = xNullFunctions.sNull(dr("Amount"))
+        mAmount = xNullFunctions.decNull(dr("Amount"))
         mDescription = xNullFunctions.sNull(dr("Description"))
         mStartDate = xNullFunctions.dNull(dr("StartDate"))
         If dr.Table.Columns.Contains("AccountNumber") Then AccountNumber = xNullFunctions.sNull(dr("AccountNumber"))
