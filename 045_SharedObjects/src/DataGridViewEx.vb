@@ -28,10 +28,11 @@ Public Class DataGridViewEX
     End Property
 
     Protected Overrides Sub OnCurrentCellChanged(ByVal e As EventArgs)
-        ' Exceptions from the base handler and its subscribers are discarded.
+        ' Exceptions from the base handler and its subscribers are passed on to the caller.
         Try
             MyBase.OnCurrentCellChanged(e)
         Catch ex As Exception
+            Throw
         End Try
     End Sub
     Protected Overrides Sub OnRowStateChanged(ByVal rowIndex As Integer, ByVal e As DataGridViewRowStateChangedEventArgs)
@@ -41,6 +42,7 @@ Public Class DataGridViewEX
                 MyBase.OnRowStateChanged(rowIndex, e)
             End If
         Catch ex As Exception
+            Throw
         End Try
     End Sub
     Protected Overrides Sub OnRowValidating(e As DataGridViewCellCancelEventArgs)
