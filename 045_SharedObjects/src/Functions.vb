@@ -412,10 +412,10 @@ SkipSpace:
     Public Function PadValueMoney(ByVal input As Decimal, ByVal Len As Integer) As String
         Dim retVal As String = ""
 
-        retVal = input.ToString
+        retVal = input.ToString(System.Globalization.CultureInfo.InvariantCulture)
         Dim temp() As String = retVal.Split(".")
         If temp.Length = 1 Then
-            retVal = input.ToString & ".00"
+            retVal = input.ToString(System.Globalization.CultureInfo.InvariantCulture) & ".00"
         ElseIf temp.Length = 2 Then
             retVal = temp(0).ToString & "."
             If temp(1).Length = 2 Then
@@ -527,6 +527,8 @@ SkipSpace:
                 ctl.Enabled = False
             ElseIf TypeOf ctl Is NumericUpDown Then
                 CType(ctl, NumericUpDown).Enabled = False
+            ElseIf ctl.Controls.Count > 0 Then
+                RecurseReadonlyControls(ctl)
             End If
         Next
     End Sub
@@ -615,17 +617,17 @@ SkipSpace:
                 EndDate = DateAdd(DateInterval.Day, 6, StartDate).ToShortDateString & " 11:59:59 PM"
 
             Case AlmeVo.Enums.DateRangeTypes.ThisMonth
-                StartDate = TodayDate.Month & "/1/" & TodayDate.Year
+                StartDate = New Date(TodayDate.Year, TodayDate.Month, 1)
                 EndDate = DateAdd(DateInterval.Second, -1, DateAdd(DateInterval.Month, 1, StartDate))
 
             Case AlmeVo.Enums.DateRangeTypes.ThisQuarter
                 Dim tQuarter As Integer = CInt(Choose(TodayDate.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10))
-                StartDate = tQuarter & "/1/" & TodayDate.Year
+                StartDate = New Date(TodayDate.Year, tQuarter, 1)
                 EndDate = DateAdd(DateInterval.Second, -1, DateAdd(DateInterval.Quarter, 1, StartDate))
 
             Case AlmeVo.Enums.DateRangeTypes.ThisYear
-                StartDate = "1/1/" & TodayDate.Year
-                EndDate = "12/31/" & TodayDate.Year & " 11:59:59 PM"
+                StartDate = New Date(TodayDate.Year, 1, 1)
+                EndDate = New Date(TodayDate.Year, 12, 31, 23, 59, 59)
 
             Case AlmeVo.Enums.DateRangeTypes.Yesterday
                 StartDate = DateAdd(DateInterval.Day, -1, TodayDate)
@@ -637,19 +639,19 @@ SkipSpace:
 
             Case AlmeVo.Enums.DateRangeTypes.LastMonth
                 TodayDate = DateAdd(DateInterval.Month, -1, TodayDate)
-                StartDate = TodayDate.Month & "/1/" & TodayDate.Year
+                StartDate = New Date(TodayDate.Year, TodayDate.Month, 1)
                 EndDate = DateAdd(DateInterval.Second, -1, DateAdd(DateInterval.Month, 1, StartDate))
 
             Case AlmeVo.Enums.DateRangeTypes.LastQuarter
                 TodayDate = DateAdd(DateInterval.Quarter, -1, TodayDate)
                 Dim tQuarter As Integer = CInt(Choose(TodayDate.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10))
-                StartDate = tQuarter & "/1/" & TodayDate.Year
+                StartDate = New Date(TodayDate.Year, tQuarter, 1)
                 EndDate = DateAdd(DateInterval.Second, -1, DateAdd(DateInterval.Quarter, 1, StartDate))
 
             Case AlmeVo.Enums.DateRangeTypes.LastYear
                 TodayDate = DateAdd(DateInterval.Year, -1, TodayDate)
-                StartDate = "1/1/" & TodayDate.Year
-                EndDate = "12/31/" & TodayDate.Year & " 11:59:59 PM"
+                StartDate = New Date(TodayDate.Year, 1, 1)
+                EndDate = New Date(TodayDate.Year, 12, 31, 23, 59, 59)
 
             Case AlmeVo.Enums.DateRangeTypes.AllFuture
                 StartDate = StartDate.ToShortDateString
