@@ -140,22 +140,23 @@ Partial Public Module Globals
         If u.CheckRoleProperty("Administrator") Or u.CheckRoleProperty("Accounting Administrator") Then
             bAllowUpdate = True
         End If
-        Dim cpd As New frmClosedPeriodDialog(bAllowUpdate, bAppliedPaymentsStyle, sTypeText)
-        cpd.TopMost = True
-        cpd.TopLevel = True
-        ' Shows the dialog on the owner's thread when called from a background thread. Invoke
-        ' returns Object, which is converted to Boolean.
-        If owner.InvokeRequired Then
-            Return owner.Invoke(Function() As Boolean
-                                    Return cpd.ShowDialog(GetAppParentWindow()) = DialogResult.OK
-                                End Function)
-        Else
-            If cpd.ShowDialog(GetAppParentWindow()) = DialogResult.OK Then
-                Return True
+        Using cpd As New frmClosedPeriodDialog(bAllowUpdate, bAppliedPaymentsStyle, sTypeText)
+            cpd.TopMost = True
+            cpd.TopLevel = True
+            ' Shows the dialog on the owner's thread when called from a background thread. Invoke
+            ' returns Object, which is converted to Boolean.
+            If owner.InvokeRequired Then
+                Return owner.Invoke(Function() As Boolean
+                                        Return cpd.ShowDialog(GetAppParentWindow()) = DialogResult.OK
+                                    End Function)
             Else
-                Return False
+                If cpd.ShowDialog(GetAppParentWindow()) = DialogResult.OK Then
+                    Return True
+                Else
+                    Return False
+                End If
             End If
-        End If
+        End Using
 
     End Function
     ''' <summary>
@@ -168,8 +169,9 @@ Partial Public Module Globals
         If u.CheckRoleProperty("Administrator") Or u.CheckRoleProperty("Accounting Administrator") Then
             bAllowUpdate = True
         End If
-        Dim cpd As New frmClosedPeriodMultiDialog(bAllowUpdate, arComboObj)
-        Return cpd.ShowDialog = DialogResult.OK
+        Using cpd As New frmClosedPeriodMultiDialog(bAllowUpdate, arComboObj)
+            Return cpd.ShowDialog = DialogResult.OK
+        End Using
     End Function
     ''' <summary>
     ''' Replaces the caller's list through ByRef. Entries appear in the order they are added:
