@@ -222,6 +222,16 @@ Imports AlmeVo
 		Else
 			mBinaryToken = String.Empty
 		End If
+		If HasField(info, "AllCostCenters") = True Then
+			mAllCostCenters = info.GetBoolean("AllCostCenters")
+			Dim ccs As ArrayList = CType(info.GetValue("AssignedCostCenters", GetType(System.Collections.ArrayList)), Collections.ArrayList)
+			mAssignedCostCenters = New List(Of Integer)
+			If ccs IsNot Nothing Then
+				For Each cc As Object In ccs
+					mAssignedCostCenters.Add(CInt(cc))
+				Next
+			End If
+		End If
 	End Sub
 	Public Function HasField(ByVal info As SerializationInfo, ByVal fieldName As String) As Boolean
 		Dim enumerator As SerializationInfoEnumerator = info.GetEnumerator
@@ -275,6 +285,8 @@ Imports AlmeVo
 		info.AddValue("RoleProperties", mAllowedRoleProperties, GetType(System.Collections.ArrayList))
 		info.AddValue("RoleID", mRoleID, GetType(Integer))
 		info.AddValue("BinaryToken", mBinaryToken, GetType(String))
+		info.AddValue("AllCostCenters", mAllCostCenters, GetType(Boolean))
+		info.AddValue("AssignedCostCenters", If(mAssignedCostCenters Is Nothing, New ArrayList, New ArrayList(mAssignedCostCenters)), GetType(System.Collections.ArrayList))
 	End Sub
 	Function WSUsrBin() As Byte()
 		Dim ub() As Byte = Nothing
