@@ -84,15 +84,15 @@ Public Class ScreenCaptureUtility
 
                 Try
                     BitBlt(bitmapDC, 0, 0, width, height, windowDC, 0, 0, SRCCOPY)
-
-                    ' Draw mouse cursor if requested
-                    If includeMouseCursor Then
-                        DrawCursor(graphics)
-                    End If
                 Finally
                     graphics.ReleaseHdc(bitmapDC)
                     ReleaseDC(windowHandle, windowDC)
                 End Try
+
+                ' Draw mouse cursor if requested
+                If includeMouseCursor Then
+                    DrawCursor(graphics, New Point(windowRect.Left, windowRect.Top))
+                End If
             End Using
 
             Return bitmap
@@ -101,13 +101,13 @@ Public Class ScreenCaptureUtility
         End Try
     End Function
 
-    Private Shared Sub DrawCursor(g As Graphics)
+    Private Shared Sub DrawCursor(g As Graphics, origin As Point)
         Try
             Dim cursor As Cursor = Cursor.Current
             Dim cursorPos As Point = Cursor.Position
 
             If cursor IsNot Nothing Then
-                cursor.Draw(g, New Rectangle(cursorPos.X, cursorPos.Y,
+                cursor.Draw(g, New Rectangle(cursorPos.X - origin.X, cursorPos.Y - origin.Y,
                           cursor.Size.Width, cursor.Size.Height))
             End If
         Catch
