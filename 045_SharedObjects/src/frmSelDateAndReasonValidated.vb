@@ -133,9 +133,9 @@ Public Class frmSelDateAndReasonValidated
         ' button changes nothing there.
         If mDesiredDate > New DateTime(1900, 1, 1) Then
             If mIsReversal And mClientID > 0 Then
-                ' A suggestion before the last AllTransactions closing date moves to the day after
+                ' A suggestion on or before the last AllTransactions closing date moves to the day after
                 ' it. For example, a closing date of 31 Mar gives 1 Apr.
-                If mDesiredDate < Globals.CCSettings.GetLastClosingDate(mClientID, AlmeVo.Enums.ClosingTypes.AllTransactions) Then
+                If mDesiredDate.Date <= Globals.CCSettings.GetLastClosingDate(mClientID, AlmeVo.Enums.ClosingTypes.AllTransactions).Date Then
                     mDesiredDate = Globals.CCSettings.GetLastClosingDate(mClientID, AlmeVo.Enums.ClosingTypes.AllTransactions).AddDays(1)
                 End If
             End If
