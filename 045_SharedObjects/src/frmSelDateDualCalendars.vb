@@ -32,9 +32,8 @@ Public Class frmSelDateDualCalendars
     End Property
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
-        ' Only month and day are tested, so 1 Jan to 31 Dec passes without asking whatever the
-        ' years.
-        If (calStart.SelectedDate.Month <> 1 Or calStart.SelectedDate.Day <> 1 Or calEndDate.SelectedDate.Month <> 12 Or calEndDate.SelectedDate.Day <> 31) Then
+        ' Only 1 Jan to 31 Dec of one and the same year passes without asking.
+        If (calStart.SelectedDate.Month <> 1 Or calStart.SelectedDate.Day <> 1 Or calEndDate.SelectedDate.Month <> 12 Or calEndDate.SelectedDate.Day <> 31 Or calStart.SelectedDate.Year <> calEndDate.SelectedDate.Year) Then
             ' Answering No leaves DialogResult unset, so the dialog stays open.
             If MsgBox("You have selected a non-typical period for generating 1099's, the resulting output may not contain all pertinent information for tax filing.  Do you wish to continue?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Confirm") = MsgBoxResult.No Then
                 Exit Sub
