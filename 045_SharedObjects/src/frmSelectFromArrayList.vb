@@ -239,8 +239,8 @@ Public Class frmSelectFromArrayList
                 Dim Dir1 As String = ""
                 Dim StName2 As String = ""
                 Dim Dir2 As String = ""
-                Dim StGList As String = e.CellValue1
-                Dim StGList2 As String = e.CellValue2
+                Dim StGList As String = If(e.CellValue1, "")
+                Dim StGList2 As String = If(e.CellValue2, "")
                 Dim SortResult As Integer
                 Dim reg As System.Text.RegularExpressions.Match
                 ' The lazy Dir group takes the first word after the number. "123 N Main St" gives
@@ -381,8 +381,8 @@ Public Class frmSelectFromArrayList
                 Dim UnitSortLetter1 As String = ""
                 Dim UnitSortNum2 As Decimal = 0
                 Dim UnitSortLetter2 As String = ""
-                Dim unitnumberVal1 As String = e.CellValue1
-                Dim unitnumberVal2 As String = e.CellValue2
+                Dim unitnumberVal1 As String = If(e.CellValue1, "")
+                Dim unitnumberVal2 As String = If(e.CellValue2, "")
                 ' Same number-then-letter split as in the Address1 case.
                 If IsNumeric(unitnumberVal1) Then
                     UnitSortNum1 = CType(unitnumberVal1, Decimal)
@@ -428,8 +428,8 @@ Public Class frmSelectFromArrayList
                 Dim LotSortLetter1 As String = ""
                 Dim LotSortNum2 As Decimal = 0
                 Dim LotSortLetter2 As String = ""
-                Dim LotnumberVal1 As String = e.CellValue1
-                Dim LotnumberVal2 As String = e.CellValue2
+                Dim LotnumberVal1 As String = If(e.CellValue1, "")
+                Dim LotnumberVal2 As String = If(e.CellValue2, "")
                 ' Lot numbers use the same number-then-letter split and order as unit numbers.
                 If IsNumeric(LotnumberVal1) Then
                     LotSortNum1 = CType(LotnumberVal1, Decimal)
