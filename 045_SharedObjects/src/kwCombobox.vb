@@ -105,8 +105,8 @@ Public Class kwCombobox
                 e.Handled = True
             Else
                 ' With MustMatch off, the text plus the key is kept as free text for the next key
-                ' press.
-                theString = Text & e.KeyChar.ToString()
+                ' press. A Backspace keeps the shortened search instead.
+                If Asc(e.KeyChar) <> Keys.Back Then theString = Text & e.KeyChar.ToString()
             End If
         End If
 
