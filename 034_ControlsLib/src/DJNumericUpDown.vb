@@ -119,12 +119,12 @@ Public Class DJNumericUpDown
     End Sub
 
     ''' <summary>
-    ''' Negative values are reset to 0 whatever Minimum is, so -5 becomes 0. The reset raises
-    ''' this event again, which then sees 0 and stops.
+    ''' Negative values are reset to 0 unless Minimum is below 0, so -5 becomes 0 with the default
+    ''' Minimum. The reset raises this event again, which then sees 0 and stops.
     ''' </summary>
     Private Sub DJNumericUpDown_EditValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Me.EditValueChanged
         Me.DoValidate()
-        If Value < 0 Then Me.EditValue = 0
+        If Value < 0 And Properties.MinValue >= 0 Then Me.EditValue = 0
 
     End Sub
 
