@@ -108,7 +108,7 @@ Partial Public Class frmBudgeting
         Dim sw As New Stopwatch
         sw.Start()
         Try
-            Dim frm As New frmSelectBudget(gUsr)
+            Using frm As New frmSelectBudget(gUsr)
             Dim sSQL As String = ""
             ' Unsaved edits are handled before the picker opens. No discards them, Yes saves
             ' through the Save button, and Cancel leaves the current budget open.
@@ -172,6 +172,7 @@ Partial Public Class frmBudgeting
                     Cursor.Show()
                 End If
             End If
+            End Using
 
         Catch ex As Exception
             MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
@@ -208,6 +209,7 @@ Partial Public Class frmBudgeting
                             MsgBox("The budget was deleted.", MsgBoxStyle.Information, "Budget Deleted")
                         Else
                             ' If the database delete fails, the form keeps showing the budget.
+                            MsgBox(sMsg, MsgBoxStyle.Exclamation, gBrandName)
                             Exit Sub
                         End If
                     End If
@@ -382,6 +384,7 @@ Partial Public Class frmBudgeting
                 If frm.nudChange.Value <> 0 Then
                     ApplyPercentageChange(frm.nudChange.Value)
                 End If
+                frm.Dispose()
 
                 ClearForm()
                 For Each clnt As Client In cboClients.Items
