@@ -295,10 +295,15 @@ Partial Public Class frmBudgeting
 
                 If aBudget IsNot Nothing Then
                     ' The wait cursor covers loading the lines and repopulating the grid, and is
-                    ' reset only on the success path.
+                    ' reset on the success path and when the lines fail to load.
                     Me.Cursor = Cursors.WaitCursor
                     System.Windows.Forms.Cursor.Show()
                     aBudget.LoadBudgetLines(strErr)
+                    If strErr <> "" Then
+                        Me.Cursor = Cursors.Default
+                        MsgBox(strErr, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                        Exit Sub
+                    End If
 
                     curBudget = aBudget
 
@@ -387,7 +392,8 @@ Partial Public Class frmBudgeting
                     Call SaveSettings()
 
                 Catch ex As Exception
-
+                    LoggingService.MethodTimeLogger.Fault(TryCast(System.Reflection.MethodBase.GetCurrentMethod(), System.Reflection.MethodBase), ex)
+                    MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                 Finally
                     Me.Cursor = Cursors.Default
                     Application.DoEvents()
