@@ -77,6 +77,7 @@ Partial Public Class frmBudgeting
 
             ' The loop below reads the table by the name "Clients" given here.
             DT.SelectFill(sSQL, "Clients", ds, errString)
+            If Not String.IsNullOrEmpty(errString) Then Throw New Exception(errString)
 
             Me.cboClients.Items.Clear()
 
