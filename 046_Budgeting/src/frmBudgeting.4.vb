@@ -161,7 +161,7 @@ Partial Public Class frmBudgeting
 
                     ' The condition is checked for every account, but bMessageShown limits the
                     ' message to once per load.
-                    If curClient.ForceCostCenters And arCC.Count = 0 Then
+                    If curClient.ForceCostCenters And arCC.Count <= 1 Then
                         If Not bMessageShown Then
                             MsgBox("The currently selected client is configured to force the use of cost centers for all transactions, but has no cost centers configured.  You will not be able to enter any budget information under these conditions.", MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
                             bMessageShown = True
@@ -324,7 +324,7 @@ Partial Public Class frmBudgeting
                 Next
                 ' Index 0 is the "All" entry.
                 cmbCostCenters.SelectedIndex = 0
-                If curClient.ForceCostCenters Or arCC.Count > 0 Then
+                If curClient.ForceCostCenters Or arCC.Count > 1 Then
                     cmbCostCenters.Visible = True
                 Else
                     cmbCostCenters.Visible = False
