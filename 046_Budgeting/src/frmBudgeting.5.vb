@@ -199,9 +199,9 @@ Partial Public Class frmBudgeting
 					Next iCount
 
 					If mAmt <> 0 Then
-						mDT.Rows(RowIndex).Item("Budget Total") = mAmt
+						dr.Item("Budget Total") = mAmt
 					Else
-						mDT.Rows(RowIndex)("Budget Total") = 0
+						dr("Budget Total") = 0
 					End If
 
 					Me.gvBudget.EndDataUpdate()

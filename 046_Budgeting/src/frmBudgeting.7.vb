@@ -84,7 +84,7 @@ Partial Public Class frmBudgeting
                         End If
 
                         'Compute the totals and net total.
-                        Me.ComputeTotal(RowFoundIndex, False)
+                        Me.ComputeTotal(gvBudget.GetRowHandle(RowFoundIndex), False)
                     Next
                 Else
                     'Bad - unable to load the account list.
