@@ -126,9 +126,9 @@ Partial Public Class frmBudgeting
 
                             End With
 
-                            ' This filter always includes the cost-center term, with the same CCID
-                            ' as the account loop.
-                            For Each AccDR As DataRow In .Select("AccountID > 0 AND CategoryID = " & xNullFunctions.iNull(ao.ID, 1) & " AND CostCenterID = " & xNullFunctions.iNull(CCID, 1))
+                            ' This filter includes the cost-center term only when a cost center is
+                            ' selected, matching the account loop.
+                            For Each AccDR As DataRow In .Select("AccountID > 0 AND CategoryID = " & xNullFunctions.iNull(ao.ID, 1) & If(CCID > -1, " AND CostCenterID = " & xNullFunctions.iNull(CCID, 1), ""))
                                 tDR.Item("Budget Total") += xNullFunctions.decNull(AccDR.Item("Budget Total"))
                                 For i = 0 To 11
                                     tDR.Item("Month" & i) += xNullFunctions.decNull(AccDR.Item("Month" & i))
@@ -191,8 +191,8 @@ Partial Public Class frmBudgeting
             With mDT
 
                 'Recalculate all totals
-                Dim CCID As Integer = 1
-                ' With nothing selected CCID stays 1, so only cost center 1 rows are counted.
+                Dim CCID As Integer = -1
+                ' With nothing selected CCID stays -1, so rows of every cost center count.
                 If cmbCostCenters.SelectedItem IsNot Nothing Then CCID = CType(cmbCostCenters.SelectedItem, ComboObj).ID
 
                 For Each dr As DataRow In .Rows
