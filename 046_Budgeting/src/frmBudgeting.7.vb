@@ -88,6 +88,7 @@ Partial Public Class frmBudgeting
                     Next
                 Else
                     'Bad - unable to load the account list.
+                    bIsLoading = False
                     Exit Sub
                 End If
 
