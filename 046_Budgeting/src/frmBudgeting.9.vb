@@ -28,6 +28,8 @@ Partial Public Class frmBudgeting
         Dim sw As Stopwatch = Stopwatch.StartNew()
 
         Try
+            Dim xlAppNew As Microsoft.Office.Interop.Excel.Application = Nothing
+
             Try
                 '* Check for active budget
                 Dim bNoActiveCase As Boolean = False
@@ -41,7 +43,7 @@ Partial Public Class frmBudgeting
                     Exit Sub
                 End If
 
-                Dim xlAppNew As Microsoft.Office.Interop.Excel.Application = New Microsoft.Office.Interop.Excel.Application()
+                xlAppNew = New Microsoft.Office.Interop.Excel.Application()
 
                 '* Get a new workbook
                 Dim wbs As Microsoft.Office.Interop.Excel.Workbooks = xlAppNew.Workbooks
@@ -245,6 +247,20 @@ Partial Public Class frmBudgeting
                 ' Export errors are shown to the user and end here. They are not logged as faults
                 ' or rethrown.
                 MsgBox(ex.Message, MsgBoxStyle.Exclamation, gBrandName)
+
+                ' Stop the progress worker and close the hidden Excel instance so nothing is left
+                ' running after a failed export.
+                bw1.CancelAsync()
+
+                If xlAppNew IsNot Nothing Then
+                    xlAppNew.DisplayAlerts = False
+                    xlAppNew.Quit()
+                    releaseObject(xlAppNew)
+                    xlAppNew = Nothing
+
+                    GCwrap.Collect()
+                    GCwrap.WaitForPendingFinalizers()
+                End If
 
             End Try
         Catch ex As Exception
