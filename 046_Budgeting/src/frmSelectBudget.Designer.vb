@@ -22,6 +22,7 @@ Partial Class frmSelectBudget
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmSelectBudget))
         Me.cboClients = New SharedObjects.kwCombobox()
         Me.Label1 = New System.Windows.Forms.Label()
@@ -30,7 +31,7 @@ Partial Class frmSelectBudget
         Me.cboNames = New SharedObjects.kwCombobox()
         Me.Label3 = New System.Windows.Forms.Label()
         Me.btnCancel = New ControlsLib.DJButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnSelect = New ControlsLib.DJButton()
         CType(Me.cboClients, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.cboClients.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
