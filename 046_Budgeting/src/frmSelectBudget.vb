@@ -51,9 +51,12 @@ Public Class frmSelectBudget
 
             cboClients.Items.Clear()
             sql = "EXEC [LoadAllAssignedClients] " & iNull(mUser.RefID, 1)
-            Common_Objects.Globals.DT.SelectFill(sql, "Clients", ds, result)
+            If Not Common_Objects.Globals.DT.SelectFill(sql, "Clients", ds, result) Then
+                MsgBox(result)
+                Exit Sub
+            End If
             sql = "EXEC LoadAllBudgets " & iNull(mUser.RefID, 0)
-            ' Only this load ends the form on failure. The user sees the message in result and the
+            ' Either load ends the form on failure. The user sees the message in result and the
             ' combos stay empty.
             If Not Common_Objects.Globals.DT.SelectFill(sql, "Budgets", ds, result) Then
                 MsgBox(result)
