@@ -372,13 +372,13 @@ Public Class frmEmailAlert
             If AlmeVo.xNullFunctions.bNull(r.Cells(colSelect.Index).Value, 0, True) Then
                 Dim emlAddrs As String() = r.Cells(colEmail.Index).Value.split(";")
                 For i As Integer = 0 To emlAddrs.Length - 1
-                    If Not ary.Contains(emlAddrs(i).Trim) Then ary.Add(emlAddrs(i).Trim)
+                    If emlAddrs(i).Trim <> "" AndAlso Not ary.Contains(emlAddrs(i).Trim) Then ary.Add(emlAddrs(i).Trim)
                 Next
             End If
         Next
         Dim ar As String() = txtOtherRecipients.Text.Split(";"c)
         For i As Integer = 0 To ar.Length - 1
-            If Not ary.Contains(ar(i).Trim) Then ary.Add(ar(i).Trim)
+            If ar(i).Trim <> "" AndAlso Not ary.Contains(ar(i).Trim) Then ary.Add(ar(i).Trim)
         Next
         Return ary
     End Function
@@ -687,6 +687,7 @@ Public Class frmEmailAlert
             ' the text fits the measured size.
             Dim s As String = a.ToString & IIf(arAttachments.Count > 1, ";", "")
             Dim textSize As SizeF = g.MeasureString(s, f)
+            g.Dispose()
 
             AddHandler p.Paint, AddressOf AttachmentPanels_Paint
             AddHandler p.Click, AddressOf AttachmentPanels_Click
@@ -714,7 +715,12 @@ Public Class frmEmailAlert
             RemoveHandler p.Paint, AddressOf AttachmentPanels_Paint
             RemoveHandler p.Click, AddressOf AttachmentPanels_Click
         Next
+        Dim panels(pnlAttachments.Controls.Count - 1) As Control
+        pnlAttachments.Controls.CopyTo(panels, 0)
         pnlAttachments.Controls.Clear()
+        For Each p As Control In panels
+            p.Dispose()
+        Next
     End Sub
 #End Region
 
@@ -766,13 +772,14 @@ Public Class frmEmailAlert
             btnClose.Text = " Cancel"
             btnClose.ImageIndex = 1
             btnClose.Refresh()
-            popFileClose.Enabled = False
+            btnSend.Enabled = False
             If arEmails.Count > 0 Then
                 If MsgBox("You are about to send an email alert out to " & arEmails.Count & " recipient" & IIf(arEmails.Count = 1, "", "s") & ".  Do you want to continue?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Confirm Email Alert") = MsgBoxResult.Yes Then
 
                     Dim mail As New System.Net.Mail.SmtpClient
                     Dim c As New System.Net.Mail.MailMessage
                     Dim iSuccessCount As Integer = 0
+                    Try
 
                     Try
                         ' Setting Host throws for an empty or malformed value, which is why it has
@@ -819,16 +826,22 @@ Public Class frmEmailAlert
                     Dim ccAddresses As String() = txtCC.Text.Split(";"c)
                     Dim bccAddresses As String() = txtBCC.Text.Split(";"c)
 
-                    For i As Integer = 0 To ccAddresses.Length - 1
-                        If ccAddresses(i).Trim <> "" Then
-                            c.CC.Add(New System.Net.Mail.MailAddress(ccAddresses(i).Trim, ccAddresses(i).Trim))
-                        End If
-                    Next
-                    For i As Integer = 0 To bccAddresses.Length - 1
-                        If bccAddresses(i).Trim <> "" Then
-                            c.Bcc.Add(New System.Net.Mail.MailAddress(bccAddresses(i).Trim, bccAddresses(i).Trim))
-                        End If
-                    Next
+                    Try
+                        For i As Integer = 0 To ccAddresses.Length - 1
+                            If ccAddresses(i).Trim <> "" Then
+                                c.CC.Add(New System.Net.Mail.MailAddress(ccAddresses(i).Trim, ccAddresses(i).Trim))
+                            End If
+                        Next
+                        For i As Integer = 0 To bccAddresses.Length - 1
+                            If bccAddresses(i).Trim <> "" Then
+                                c.Bcc.Add(New System.Net.Mail.MailAddress(bccAddresses(i).Trim, bccAddresses(i).Trim))
+                            End If
+                        Next
+                    Catch ex As Exception
+                        MsgBox("The 'CC' or 'BCC' field contains an address that is not a valid email address.  Please try again.", MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, "Validation Error")
+                        Exit Sub
+
+                    End Try
 
                     c.IsBodyHtml = rHTML.Checked
                     ' SelectedIndex is used directly as the MailPriority value. The designer lists
@@ -898,6 +911,7 @@ Public Class frmEmailAlert
                         End Try
                         lblSuccess.Caption = "Success: " & iSuccessCount
                         lblFailure.Caption = "Failed: " & iFailureCount
+                        Application.DoEvents()
                         ' Cancel is only checked after a send finishes, so the current address
                         ' always completes first. The history is still saved, with Cancelled set.
                         If bCancel Then
@@ -928,9 +942,20 @@ Public Class frmEmailAlert
                         ' The note author is the From address text, not the user's name.
                         CreateNotes(eh.Subject, eh.Body, eh.Sender, arSuccess)
                     End If
+                    bRes = True
+                    Finally
+                        c.Dispose()
+                        mail.Dispose()
+                        lblMain.Caption = ""
+                        pbStatus.EditValue = 0
+                        btnClose.Text = " Close"
+                        btnClose.ImageIndex = 8
+                        bCancel = False
+                        popFileClose.Enabled = True
+                        btnSend.Enabled = True
+                    End Try
 
                 End If
-                bRes = True
             Else
                 MsgBox("There are no recipients selected or entered for this email.  Please try again.", MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation, "No Recipients")
             End If
@@ -944,6 +969,7 @@ Public Class frmEmailAlert
         btnClose.ImageIndex = 8
         bCancel = False
         popFileClose.Enabled = True
+        btnSend.Enabled = True
         If bRes Then If MsgBox("This email alert was sent.  Would you like to see a report?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "View Email Alert Report") = MsgBoxResult.Yes Then RunEmailAlertReport(txtSubject.Text)
 
     End Sub
@@ -1002,6 +1028,7 @@ Public Class frmEmailAlert
                 End If
             End If
         End If
+        f.Dispose()
     End Sub
 
     Private Sub RemoveToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles RemoveToolStripMenuItem.Click
@@ -1009,6 +1036,7 @@ Public Class frmEmailAlert
         RemoveHandler selAttachment.Paint, AddressOf AttachmentPanels_Paint
         RemoveHandler selAttachment.Click, AddressOf AttachmentPanels_Click
         pnlAttachments.Controls.Remove(selAttachment)
+        selAttachment.Dispose()
         ' The list is rebuilt from arAttachments, so the remaining panels are laid out again and
         ' the wrap positions stay correct.
         ClearAttachmentPanel()
