@@ -160,6 +160,7 @@ Public Class frmPDFReportViewer
 
             If ClientID = 0 Then
                 MsgBox("This file cannot be emailed via Caliber because there is no Client associated with this file. You can however use Adobe Reader to email this file as needed.", MsgBoxStyle.Exclamation, "Email Warning")
+                f.Dispose()
                 Exit Sub
             Else
                 Dim arGroups As ArrayList = GetGroupIDs(ClientID)
@@ -215,10 +216,12 @@ Public Class frmPDFReportViewer
                         End If
                     Else
                         MsgBox("There are no email recipients for the chosen selections.", MsgBoxStyle.Exclamation, "No Email Recipients")
+                        f.Dispose()
                         Exit Sub
                     End If
                 End If
             End If
+            f.Dispose()
             f = Nothing
         End If
     End Sub
@@ -303,14 +306,15 @@ Public Class frmPDFReportViewer
                 If System.IO.File.Exists(path) Then
                     Try
                         ' This kills every process named AcroRd32, not only one showing this file.
-                        ' The loop asks again after each kill and stops only when none are
-                        ' reported.
+                        ' The loop asks again after each kill and stops when none are
+                        ' reported or when a kill fails.
                         Dim p() As Process = Process.GetProcessesByName("AcroRd32")
 
                         While Not p.Length = 0
                             Try
                                 p(0).Kill()
                             Catch ex As Exception
+                                Exit While
                             End Try
                             p = Process.GetProcessesByName("AcroRd32")
                         End While
