@@ -43,6 +43,10 @@ Public Class frmSelectEmailRecipientType
         Dim queryString As String = ""
         queryString = "EXEC LoadClientContactGroups " & AlmeVo.xNullFunctions.iNull(ClientID, 1, True) & ", 0"
         Globals.DT.SelectFill(queryString, "G", objDataSet, sErr)
+        If sErr <> "" Then
+            System.Windows.Forms.MessageBox.Show(sErr, Me.Text, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
+            Exit Sub
+        End If
         For Each dr In objDataSet.Tables("G").Rows
             li = New Common_Objects.ListItem(AlmeVo.xNullFunctions.sNull(dr("GroupName"), 0, True), AlmeVo.xNullFunctions.iNull(dr("GroupID"), 0, True))
             cboClientContactTypes.Items.Add(li)
