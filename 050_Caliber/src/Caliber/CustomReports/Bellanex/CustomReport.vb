@@ -27,7 +27,7 @@ Namespace Caliber.CustomReports.Bellanex
 
     Public Sub New(cp As CaliberData.ConnectionParameters, iClientID As Integer, sClientName As String, sReportName As String, dStartDate As Date, dEndDate As Date, bShowAccountNumber As Boolean, bZeroBalances As Boolean, sNetIncomeLabel As String, RetainedEarningsGLAccount As Integer, FYSTartMonth As Integer, dsInput As DataSet)
         MyBase.New(cp, AlmeVo.Enums.ReportTypes.WAYearOverYear)
-        mRB = New BellanexBudgetComparison(cp, iClientID, sClientName, ReportName, dStartDate, dEndDate, bShowAccountNumber, bZeroBalances, sNetIncomeLabel, RetainedEarningsGLAccount, FYSTartMonth, dsInput)
+        mRB = New BellanexBudgetComparison(cp, iClientID, sClientName, sReportName, dStartDate, dEndDate, bShowAccountNumber, bZeroBalances, sNetIncomeLabel, RetainedEarningsGLAccount, FYSTartMonth, dsInput)
         MyBase.Landscape = True
     End Sub
     Public Sub New(cp As CaliberData.ConnectionParameters, iClientID As Integer, sClientName As String, sReportName As String, dStartDate As Date, dEndDate As Date, bShowAccountNumber As Boolean, bZeroBalances As Boolean, sNetIncomeLabel As String, RetainedEarningsGLAccount As Integer, FYSTartMonth As Integer, dsInput As DataSet, ReportID As Integer)
@@ -35,7 +35,7 @@ Namespace Caliber.CustomReports.Bellanex
         ' The inner report is built only for ReportID 75. For any other ID mRB stays Nothing, and
         ' this object has no report to run.
         If ReportID = 75 Then
-            mRB = New BellanexBudgetComparison(cp, iClientID, sClientName, ReportName, dStartDate, dEndDate, bShowAccountNumber, bZeroBalances, sNetIncomeLabel, RetainedEarningsGLAccount, FYSTartMonth, dsInput)
+            mRB = New BellanexBudgetComparison(cp, iClientID, sClientName, sReportName, dStartDate, dEndDate, bShowAccountNumber, bZeroBalances, sNetIncomeLabel, RetainedEarningsGLAccount, FYSTartMonth, dsInput)
             MyBase.Landscape = True
         End If
     End Sub
@@ -50,6 +50,7 @@ Namespace Caliber.CustomReports.Bellanex
         End Get
     End Property
     Public Overrides Function RunReport(ByRef erMsg As String) As Boolean
+        If mRB Is Nothing Then Return False
         RunReport = mRB.RunReport(erMsg)
         ' Copies the inner report's HTML onto this object, so callers that read ReportHTML here
         ' get the output.
@@ -57,6 +58,7 @@ Namespace Caliber.CustomReports.Bellanex
     End Function
 
     Public Overrides Function RunHTMLReport(ByRef erMsg As String) As Boolean
+        If mRB Is Nothing Then Return False
         RunHTMLReport = mRB.RunHTMLReport(erMsg)
     End Function
 
