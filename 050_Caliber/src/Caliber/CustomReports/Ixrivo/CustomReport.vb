@@ -41,7 +41,9 @@ Public Class CustomReport
             End If
         Next
 
-        ' ReportName reads mReportName, which this overload leaves at its empty default.
+        ' ReportName reads mReportName, which is set here so that it passes sReportName through.
+        mReportName = sReportName
+        MyBase.ReportTitle = sReportName
         mRB = New IxrivoCustomBalanceSheet(cp, iClientID, sClientName, ReportName, dEndDate, True, OperatingGLAccountId, ReserveGLAccountId, FYSTartMonth, dsInput, AlmeVo.Enums.ReportTypes.IxrivoCustomBalanceSheet)
 
     End Sub
@@ -97,8 +99,11 @@ Public Class CustomReport
     '3/26/12 - No revisions since 2/25/09
     '4/18/13 - No revisions since 3/26/12
     Public Overrides Function RunHTMLReport(ByRef erMsg As String) As Boolean
-        ' The output stays in mRB.ReportHTML and is not copied onto this object.
-        Return mRB.RunHTMLReport(erMsg)
+        ' The output is copied from mRB.ReportHTML onto this object.
+        Dim bRetVal As Boolean
+        bRetVal = mRB.RunHTMLReport(erMsg)
+        Me.ReportHTML = mRB.ReportHTML
+        Return bRetVal
     End Function
 
 End Class
