@@ -306,8 +306,8 @@ Namespace Caliber.CustomReports.Ixrivo
         End Sub
         ''' <summary>
         ''' Builds one report line from a Balances row, using the already rolled-up total rather
-        ''' than the row's own balance columns. Any exception while reading the row returns Nothing
-        ''' instead of propagating.
+        ''' than the row's own balance columns. Any exception while reading the row is passed on
+        ''' to the caller.
         ''' </summary>
         Private Function CreateChildAccount(ByVal dr As DataRow, TotalBalance As Decimal, bShowAccountNumber As Boolean) As Common_Objects.ReportAccount
             Try
@@ -320,7 +320,7 @@ Namespace Caliber.CustomReports.Ixrivo
 
                 Return ca
             Catch ex As Exception
-                Return Nothing
+                Throw
             End Try
         End Function
         Public Overrides Function RunHTMLReport(ByRef erMsg As String) As Boolean
