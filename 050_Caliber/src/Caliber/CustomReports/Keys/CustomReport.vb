@@ -30,8 +30,8 @@ Public Class CustomReport
 
     Sub New(ByVal cp As CaliberData.ConnectionParameters, ByVal iClientID As Integer, ByVal sClientName As String, ByVal sReportName As String, ByVal dReportDate As DateTime, ByVal dEndDate As DateTime, ByVal bShowAccountNumber As Boolean, ByVal bZeroBalances As Boolean, ByVal sNetIncomeLabel As String, ByVal RetainedEarningsGLAccount As Integer, ByVal FYSTartMonth As Integer, ByVal dsInput As DataSet)
         MyBase.New(cp, AlmeVo.Enums.ReportTypes.KeysResidentStaffRequests)
-        ' mRB is still Nothing at this point, so ReportName returns an empty string here.
-        mRB = New KeysResidentStaffRequests(cp, iClientID, sClientName, ReportName, dReportDate, dEndDate, bShowAccountNumber, bZeroBalances, sNetIncomeLabel, RetainedEarningsGLAccount, FYSTartMonth, dsInput)
+        ' mRB is still Nothing at this point, so the given sReportName is passed on here.
+        mRB = New KeysResidentStaffRequests(cp, iClientID, sClientName, sReportName, dReportDate, dEndDate, bShowAccountNumber, bZeroBalances, sNetIncomeLabel, RetainedEarningsGLAccount, FYSTartMonth, dsInput)
         ' Set after mRB exists, so the landscape flag belongs to this wrapper, which is what the
         ' caller prints.
         Me.Landscape = True
@@ -48,7 +48,7 @@ Public Class CustomReport
         ' Any other ReportID leaves mRB as Nothing. ReportName then returns an empty string, but
         ' RunReport and RunHTMLReport will throw.
         If ReportID = AlmeVo.Enums.ReportTypes.KeysResidentStaffRequests Then
-            mRB = New KeysResidentStaffRequests(cp, iClientID, sClientName, ReportName, dReportDate, dEndDate, bShowAccountNumber, bZeroBalances, sNetIncomeLabel, RetainedEarningsGLAccount, FYSTartMonth, dsInput)
+            mRB = New KeysResidentStaffRequests(cp, iClientID, sClientName, sReportName, dReportDate, dEndDate, bShowAccountNumber, bZeroBalances, sNetIncomeLabel, RetainedEarningsGLAccount, FYSTartMonth, dsInput)
             Me.Landscape = True
 
             Me.Landscape = True
