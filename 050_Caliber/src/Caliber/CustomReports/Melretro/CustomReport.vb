@@ -218,7 +218,7 @@ Public Class CustomReport
 
     ''' <summary>
     ''' Builds a report line for one account with a precomputed total, which already includes its
-    ''' descendants. Returns Nothing if reading the row throws.
+    ''' descendants. An exception while reading the row is passed on to the caller.
     ''' </summary>
     Private Function CreateChildAccount(dr As System.Data.DataRow, TotalBalance As Decimal, bShowAccountNumber As Boolean) As Common_Objects.ReportAccount
         Try
@@ -234,7 +234,7 @@ Public Class CustomReport
             Next
             Return ra
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
