@@ -250,7 +250,7 @@ Public Class PELRAVELBudgetComparisonByCC
                                     ' so the closing loop over ytdBalances picks up only accounts
                                     ' that never appeared in any month.
                                     drY("Used") = 1
-                                    Dim GrandDrs() As DataRow = mDSBalances.Tables("ytdBalances").Select("ParentID = " & iNull(dr("AccountID"), , True))
+                                    Dim GrandDrs() As DataRow = mDSBalances.Tables("ytdBalances").Select("ParentID = " & iNull(dr("AccountID"), , True) & " AND CostCenterID = " & iNull(ccItem.CostCenterID, 1, True))
                                     For Each GrandDr As DataRow In GrandDrs
                                         ytdAmount += decNull(GrandDr("Balance"))
                                         totcount += iNull(GrandDr("TransactionCount"), , True)
@@ -378,7 +378,7 @@ Public Class PELRAVELBudgetComparisonByCC
                     Next
                 Next
                 'Loops through all the ytd balances and add any that weren't added
-                Dim ytdDrs() As DataRow = mDSBalances.Tables("ytdBalances").Select("Used IS NULL AND CostCenterID = " & iNull(ccItem.CostCenterID, 1, True), "CategoryName, AccountNumber")
+                Dim ytdDrs() As DataRow = mDSBalances.Tables("ytdBalances").Select("(ParentID = 0  OR ParentID IS NULL) AND Used IS NULL AND CostCenterID = " & iNull(ccItem.CostCenterID, 1, True), "CategoryName, AccountNumber")
                 For Each dr As DataRow In ytdDrs
                     Dim totBal As Decimal = decNull(dr("Balance"))
                     Dim tCount As Integer = iNull(dr("TransactionCount"), , True)
