@@ -286,14 +286,15 @@ Public Class PELRAVELCashFlowByCC
             sb.Append("</style>" & vbNewLine)
 
             sb.Append("<table width = ""100%"" border = ""0"">" & vbNewLine)
+            Dim bodyStart As Integer = sb.Length
             For Each cc As SharedObjects.ComboObj In mCostCenters
                 Dim pageHtml As String = ""
                 ' The first page that fails stops the whole report. erMsg then holds that page's
                 ' message, and mHTML is not assigned.
                 If Not RunHTMLReportPage(cc, pageHtml, erMsg) Then Return False
+                ' A page break goes between printed cost centers only, never after the last one.
+                If pageHtml <> "" AndAlso sb.Length > bodyStart Then sb.Append("<p class=""break"">&nbsp;</p>")
                 sb.Append(pageHtml)
-                ' A page break goes between cost centers only, never after the last one.
-                If mCostCenters.IndexOf(cc) < mCostCenters.Count - 1 Then sb.Append("<p class=""break"">&nbsp;</p>")
             Next
             sb.Append("</table>")
             sb.Append("</body></html>")
