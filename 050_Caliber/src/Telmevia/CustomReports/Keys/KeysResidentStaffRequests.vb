@@ -737,6 +737,7 @@ Public Class KeysResidentStaffRequests
         ' Counts and averages are kept in separate accumulators, and bDisplayAvg chooses which
         ' pair is written after the month cells.
         Dim YTDPriorValue As Integer = 0, YTDPriorValueAvg As Decimal = 0.0, YTDValue As Integer = 0, YTDValueAvg As Decimal = 0.0, bDisplayAvg As Boolean = False
+        Dim YTDAvgMonths As Integer = 0
         Dim DateObj As DateObject
         For Each DateObj In arDateObj
             Dim ObjByType As TypeObject = Nothing, sVal As String = ""
@@ -769,6 +770,7 @@ Public Class KeysResidentStaffRequests
                         YTDValue = YTDValue + ObjByType.Completed
                     Case ItemType.AvgTimeToComplete
                         YTDValueAvg = YTDValueAvg + ObjByType.AvgTime
+                        If ObjByType.AvgTime <> 0 Then YTDAvgMonths = YTDAvgMonths + 1
                 End Select
             End If
 
@@ -801,6 +803,7 @@ Public Class KeysResidentStaffRequests
         Next
         If bDisplayAvg Then
             Dim sYTDAvg As String = ""
+            If YTDAvgMonths > 0 Then YTDValueAvg = YTDValueAvg / YTDAvgMonths
             ' This uses the same thresholds as AvgTimeDisplay. A value over 24 becomes days, zero
             ' shows "0", and anything else shows hours.
             If YTDValueAvg > 24 Then
