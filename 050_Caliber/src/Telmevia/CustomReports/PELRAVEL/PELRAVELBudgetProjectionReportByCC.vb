@@ -321,10 +321,10 @@ Public Class PELRAVELBudgetProjectionReportByCC
                     ' not filtered by Used because nothing marks them.
                     For Each row As DataRow In mDSBalances.Tables("Budgeted" & ccObject.ARDateRanges.IndexOf(DR).ToString).Select("(ParentID = 0  OR ParentID IS NULL) AND CostCenterID = " & iNull(ccObject.CostCenterID, 1), "CategoryName, AccountNumber")
                         Dim dBUDBalance As Decimal = decNull(row("BudgetedAmount"))
-                        ' Child rows contribute their Balance column, while the parent contributes
-                        ' its BudgetedAmount.
+                        ' Child rows contribute their BudgetedAmount, as the parent
+                        ' does.
                         For Each rowytd As DataRow In mDSBalances.Tables("Budgeted" & ccObject.ARDateRanges.IndexOf(DR).ToString).Select("ParentID = " & iNull(row("AccountID"), 0) & " AND CostCenterID = " & iNull(ccObject.CostCenterID, 1))
-                            dBUDBalance += decNull(rowytd("Balance"))
+                            dBUDBalance += decNull(rowytd("BudgetedAmount"))
                         Next
 
                         ' Only Expense and Income types feed the summary budget totals; reserve
@@ -384,9 +384,9 @@ Public Class PELRAVELBudgetProjectionReportByCC
                 For Each row As DataRow In mDSBalances.Tables("ytdBalances").Select("Used IS NULL AND CostCenterID = " & iNull(ccObject.CostCenterID, 1), "CategoryName, AccountNumber")
                     Dim dBalance As Decimal = decNull(row("Balance"))
                     Dim iTransactionCount As Integer = iNull(row("TransactionCount"))
-                    ' Unlike the child select in the monthly pass, this one is not filtered by
+                    ' Like the child select in the monthly pass, this one is filtered by
                     ' cost center.
-                    For Each childrowytd As DataRow In mDSBalances.Tables("ytdBalances").Select("ParentID = " & iNull(row("AccountID")))
+                    For Each childrowytd As DataRow In mDSBalances.Tables("ytdBalances").Select("ParentID = " & iNull(row("AccountID")) & " AND CostCenterID = " & iNull(ccObject.CostCenterID, 1))
                         dBalance += decNull(childrowytd("Balance"))
                         iTransactionCount += iNull(childrowytd("TransactionCount"))
                     Next
@@ -789,6 +789,7 @@ Public Class PELRAVELBudgetProjectionReportByCC
 
             sb.Append("<table width = " & Chr(34) & "100%" & Chr(34) & " border = " & Chr(34) & "0" & Chr(34) & ">")
             sb.Append(vbCrLf)
+            Dim bBreakDue As Boolean = False
             For Each cc As PELRAVELCostCenterObject In mCostCenterObjects
                 Dim bGenerateHtml As Boolean = False
                 For Each so As SummaryObject In cc.ARSummaryObjects
@@ -810,12 +811,10 @@ Public Class PELRAVELBudgetProjectionReportByCC
                     End If
                 Next
                 If bGenerateHtml Then
+                    ' A page break goes between rendered cost center sections only.
+                    If bBreakDue Then sb.Append("<p class=" & Chr(34) & "break" & Chr(34) & ">&nbsp;</p>")
                     If GenerateHTML(sb, cc, erMsg) = False Then Return False
-                End If
-                ' The page break is added after every cost center but the last, whether or not
-                ' that cost center's section was rendered.
-                If Not mCostCenterObjects.IndexOf(cc) >= mCostCenterObjects.Count - 1 Then
-                    sb.Append("<p class=" & Chr(34) & "break" & Chr(34) & ">&nbsp;</p>")
+                    bBreakDue = True
                 End If
             Next
 
@@ -944,7 +943,7 @@ Public Class PELRAVELBudgetProjectionReportByCC
             For Each DR As DateRangeObject In cCenter.ARDateRanges
                 Dim SO As SummaryObject = cCenter.ARSummaryObjects.Item(cCenter.ARDateRanges.IndexOf(DR))
 
-                HTML.Append("<td align=" & Chr(34) & "right" & Chr(34) & " width=" & Chr(34) & standardColWid.ToString & Chr(34) & ">")
+                HTML.Append("<td align=" & Chr(34) & "right" & Chr(34) & " width=" & standardColWid.ToString & ">")
                 HTML.Append(FormatCurrency(SO.InflowBudget, 2))
                 HTML.Append("</td>")
                 HTML.Append(vbCrLf)
@@ -994,7 +993,7 @@ Public Class PELRAVELBudgetProjectionReportByCC
             For Each DR As DateRangeObject In cCenter.ARDateRanges
                 Dim SO As SummaryObject = cCenter.ARSummaryObjects.Item(cCenter.ARDateRanges.IndexOf(DR))
 
-                HTML.Append("<td align=" & Chr(34) & "right" & Chr(34) & " width=" & Chr(34) & standardColWid.ToString & Chr(34) & ">")
+                HTML.Append("<td align=" & Chr(34) & "right" & Chr(34) & " width=" & standardColWid.ToString & ">")
 
                 If SO.InflowActual = SO.InflowBudget Then
                     HTML.Append(FormatCurrency(SO.InflowActual, 2))
