@@ -78,7 +78,7 @@ Namespace Caliber.CustomReports.PELRAVEL
                 Dim sb As New System.Text.StringBuilder("<!DOCTYPE html PUBLIC ""-//W3C//DTD XHTML 1.0 Transitional//EN"" ""http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd"">")
                 sb.Append("<html xmlns=""http://www.w3.org/1999/xhtml"">")
                 sb.Append("<head><title>")
-                sb.Append("Balance Sheet")
+                sb.Append("Cash Flow")
                 sb.Append("</title>")
                 'This is the print preference function called on the pop up window.
                 sb.Append("<script language=""javascript"" type=""text/javascript""> ")
@@ -251,9 +251,9 @@ Namespace Caliber.CustomReports.PELRAVEL
                         ' rows are sorted by AccountNumber, so the list order, and therefore the
                         ' display order, follows account number.
                         If PELRAVELSharedFunctions.IsOperatingInFlow(xNullFunctions.iNull(row("AccountNumber"), 0, True)) Then
-                            InflowAccounts.Add(xNullFunctions.iNull(row("AccountID"), 0, True))
+                            If Not InflowAccounts.Contains(xNullFunctions.iNull(row("AccountID"), 0, True)) Then InflowAccounts.Add(xNullFunctions.iNull(row("AccountID"), 0, True))
                         ElseIf PELRAVELSharedFunctions.IsReserveInflow(xNullFunctions.iNull(row("AccountNumber"), 0, True)) Then
-                            InflowAccounts.Add(xNullFunctions.iNull(row("AccountID"), 0, True))
+                            If Not InflowAccounts.Contains(xNullFunctions.iNull(row("AccountID"), 0, True)) Then InflowAccounts.Add(xNullFunctions.iNull(row("AccountID"), 0, True))
 
                         End If
 
@@ -432,7 +432,7 @@ Namespace Caliber.CustomReports.PELRAVEL
                 For Each row As DataRow In mDSBalances.Tables("Balances").Select("", "AccountNumber")
                     If xNullFunctions.iNull(row("TransactionCount"), 0, True) <> 0 Or xNullFunctions.decNull(row("Balance")) <> 0 Then
                         If PELRAVELSharedFunctions.IsOperatingOutflow(xNullFunctions.iNull(row("AccountNumber"), 0, True)) Or PELRAVELSharedFunctions.IsReserveOutflow(xNullFunctions.iNull(row("AccountNumber"), 0, True)) Then
-                            OutflowAccounts.Add(xNullFunctions.iNull(row("AccountID"), 0, True))
+                            If Not OutflowAccounts.Contains(xNullFunctions.iNull(row("AccountID"), 0, True)) Then OutflowAccounts.Add(xNullFunctions.iNull(row("AccountID"), 0, True))
                         End If
 
                     End If
