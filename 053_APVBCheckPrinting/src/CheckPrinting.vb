@@ -91,6 +91,7 @@ Public Class CheckPrinting
     End Sub
     Private pfc As PrivateFontCollection = New PrivateFontCollection()
     Private micrFont As Drawing.Font
+    Private mFontMemory As ArrayList = New ArrayList()
     Private Declare Auto Function AddFontMemResourceEx Lib "Gdi32.dll" (ByVal pbFont As IntPtr, ByVal cbFont As Integer, ByVal pdv As Integer, ByRef pcFonts As Integer) As IntPtr
 
     Public Function GetFont(ByVal FontResource() As String) As PrivateFontCollection
@@ -115,7 +116,8 @@ Public Class CheckPrinting
             ' Also registers the font with GDI for this process. AddMemoryFont alone only adds it
             ' to this collection.
             AddFontMemResourceEx(fontPtr, fontData.Length, 0, _x)
-            System.Runtime.InteropServices.Marshal.FreeHGlobal(fontPtr)
+            ' The collection reads this memory while it is in use, so it is freed in Dispose.
+            mFontMemory.Add(fontPtr)
         Next
 
         Return fonts
@@ -380,7 +382,8 @@ Public Class CheckPrinting
                     LoadCheckSettings(-1)
                 End If
 
-                ' Appends to mCheckPages without clearing it first.
+                ' Starts mCheckPages afresh with page 1.
+                mCheckPages.Clear()
                 Dim page As CheckPage = New CheckPage(ckSet.Dimensions, res, 1)
                 curPage = page
                 mCheckPages.Add(page)
@@ -705,6 +708,7 @@ Public Class CheckPrinting
             ' The white fill is replaced here by the voided image.
             If curPage.PageNumber > 1 Then
                 '  Multiple pages under one payment
+                g.Dispose()
                 curPage.Check.Image = curPage.VoidedCheckImage(res)
                 Exit Sub
             End If
@@ -976,6 +980,7 @@ Public Class CheckPrinting
                     DrawMICRLine(g)
                 End If
             End If
+            g.Dispose()
         End If
 
     End Sub
@@ -1128,7 +1133,7 @@ Public Class CheckPrinting
                                 rows1(curRow - 1, curCol) = GetRowData(inv, ili, clstColumns.Items(i).ToString)
                                 ' Adds to the total once per row, at the first checked column.
                                 ' Vendor credits subtract.
-                                If i = mFirstVisibleJColumn Then
+                                If curCol = 0 Then
                                     If ili.VendorCredit = True Then
                                         total -= xNullFunctions.decNull(dgRow.Cells(6).Value, 0, True, Nothing)
                                     Else
@@ -1169,9 +1174,8 @@ Public Class CheckPrinting
                             For i As Integer = 0 To clstColumns.Items.Count - 1
                                 If clstColumns.GetItemChecked(i) = True Then
                                     rows1(curRow - 1, curCol) = GetRowData(inv, ili, clstColumns.Items(i).ToString)
-                                    ' On the payment path a line counts toward the total only when
-                                    ' column 0 is checked, because the test is on item index 0.
-                                    If i = 0 Then
+                                    ' Adds to the total once per row, at the first checked column.
+                                    If curCol = 0 Then
                                         If ili.VendorCredit = True Then
                                             total -= ili.PaymentAmount
                                         Else
@@ -1197,6 +1201,7 @@ Public Class CheckPrinting
                     curPage = mCheckPages.Item(pageCount - 1)
                 End If
 
+                g.Dispose()
                 g = Graphics.FromImage(curPage.Stub.Image)
                 g.FillRectangle(Brushes.White, 0, 0, curPage.Stub.Image.Width, curPage.Stub.Image.Height)
                 Dim curTopColumn As Integer = 0
@@ -1438,6 +1443,7 @@ Public Class CheckPrinting
             ' With 20 rows at 9 per page, this is 2, so the total goes in the third row slot.
             Dim recSze As Integer = numRowsAvailable Mod verticalLimit
             g.DrawString(query, fntRows, Brushes.Black, curX - L - 2, 150 + ((recSze + 1) * rowHeight))
+            g.Dispose()
         End If
     End Sub
 
@@ -1465,9 +1471,9 @@ Public Class CheckPrinting
     End Function
 
     Private Function GetAmountText(amt As Decimal, ByRef g As Graphics) As String
-        Dim check1 As String = ConvertCurrencyToEnglish(amt)
+        Dim check1 As String = ConvertCurrencyToEnglish(Math.Round(amt, 2, MidpointRounding.AwayFromZero))
         Dim amtText As String = ""
-        Dim dcstring() As String = CStr(amt).Split("."c)
+        Dim dcstring() As String = Math.Round(amt, 2, MidpointRounding.AwayFromZero).ToString("0.00", System.Globalization.CultureInfo.InvariantCulture).Split("."c)
         Dim amtF As String = ""
         Dim strDollars As String = "DOLLARS"
         Dim strDollarsHoriz As String = "Dollars"
@@ -1475,8 +1481,8 @@ Public Class CheckPrinting
             strDollars = ""
             strDollarsHoriz = ""
         End If
-        ' Cents come from the text after "." in CStr(amt). For 12.5 that is "5", which is widened
-        ' to "50" to give "and 50/100". A whole amount has no "." and prints "00/100".
+        ' Cents come from the amount rounded to two places and written with a "." separator. For
+        ' 12.5 that is "50", giving "and 50/100". A whole amount prints "00/100".
         If dcstring.Length = 2 Then
             If dcstring(1).Length = 1 Then dcstring(1) += "0"
             amtText = " and " & dcstring(1) & "/100 * " & strDollarsHoriz
@@ -1830,7 +1836,8 @@ Public Class CheckPrinting
                 Dim NewSig As Bitmap
                 Dim ar As Decimal = 1
 
-                ms.Write(b, 0, b.Length - 1)
+                ms.Write(b, 0, b.Length)
+                ms.Position = 0
                 bmp = New Bitmap(ms)
                 ar = bmp.Height / bmp.Width
                 ' Fits the signature into a box as wide as the signature line, from x 1530 to
@@ -1898,7 +1905,7 @@ Public Class CheckPrinting
                 ' Vendor credits show as negative amounts.
                 retval = FormatCurrency(ili.Amount * IIf(ili.VendorCredit = True, -1, 1))
             Case "Amt Paid"
-                retval = FormatCurrency(ili.RemainingBalance * IIf(ili.VendorCredit = True, -1, 1))
+                retval = FormatCurrency(If(curPayment Is Nothing, ili.RemainingBalance, ili.PaymentAmount) * IIf(ili.VendorCredit = True, -1, 1))
             Case "Client Name"
                 ' Multi-client invoices (ClientID -1) take the client name from the line item.
                 If inv.ClientID = -1 Then
@@ -1966,6 +1973,7 @@ Public Class CheckPrinting
         Dim sMsg As String = ""
         Dim sSQL As String = "EXEC LoadPayee " & AlmeVo.xNullFunctions.iNull(curInvoice.PayeeType, 1, True) & "," & AlmeVo.xNullFunctions.iNull(curInvoice.PayeeID, 1, True)
 
+        curPayee = Nothing
         lDT.SelectFill(sSQL, "P", ds, sMsg)
         If Not ds.Tables("P") Is Nothing Then
             For Each r As DataRow In ds.Tables("P").Rows
@@ -2007,7 +2015,7 @@ Public Class CheckPrinting
         Dim sMsg As String = ""
         Dim sSQL As String = ""
         ' curBank is cleared first, so no row leaves it Nothing and GetCheckPages reports it.
-        ' LoadAccount and LoadPayee keep their previous objects when no row comes back.
+        ' LoadAccount keeps its previous object when no row comes back.
         curBank = Nothing
 
         sSQL = "EXEC LoadBankFromAccountID " & xNullFunctions.iNull(curInvoice.PaymentGLAccountID1, 1, True)
@@ -2053,13 +2061,19 @@ Public Class CheckPrinting
 
     ' IDisposable
     Protected Overridable Sub Dispose(disposing As Boolean)
-        ' Only the data object is released. Its own errors are ignored.
+        ' The data object, the MICR font and its font memory are released. Data object errors are ignored.
         If Not Me.disposedValue Then
             If disposing Then
                 Try
                     If lDT IsNot Nothing Then lDT.Dispose()
                 Catch ex As Exception
                 End Try
+                If micrFont IsNot Nothing Then micrFont.Dispose()
+                If pfc IsNot Nothing Then pfc.Dispose()
+                For Each p As IntPtr In mFontMemory
+                    System.Runtime.InteropServices.Marshal.FreeHGlobal(p)
+                Next
+                mFontMemory.Clear()
             End If
         End If
         Me.disposedValue = True
