@@ -177,6 +177,7 @@ Public Class NotePanel
     ''' the hit-test zones.
     ''' </summary>
     Private Sub PaintEdges()
+        If g IsNot Nothing Then g.Dispose()
         g = Me.CreateGraphics
         g.DrawRectangle(Pens.DarkGray, 2, 2, InnerPanel.Width + 4, InnerPanel.Height + 4)
         g.DrawRectangle(Pens.Red, 1, 1, 3, 3)
