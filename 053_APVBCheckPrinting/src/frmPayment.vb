@@ -229,10 +229,10 @@ Public Class frmPayment
 
         curPageNumber = 1
 
-        ' Credit lines, whether VendorCredit or ManualVendorCredit, subtract. For example, 300 +
+        ' VendorCredit lines subtract, as in btnPrint_Click and GetNewPayment. For example, 300 +
         ' 200 applied with a 50 credit gives 450.
         For i As Integer = 0 To dgMain.Rows.Count - 1
-            If DirectCast(dgMain.Rows(i).Tag, InvoiceLineItem).VendorCredit Or DirectCast(dgMain.Rows(i).Tag, InvoiceLineItem).ManualVendorCredit Then
+            If DirectCast(dgMain.Rows(i).Tag, InvoiceLineItem).VendorCredit Then
                 CheckAmount -= xNullFunctions.decNull(dgMain.Rows(i).Cells(colApply.Name).Value)
             Else
                 CheckAmount += xNullFunctions.decNull(dgMain.Rows(i).Cells(colApply.Name).Value)
@@ -452,8 +452,7 @@ Public Class frmPayment
 
                 curRow.CreateCells(dgMain, curLineItem.VendorCode, curLineItem.Description, CurExpenseGLAccountCode, CurCostCenterCode, FormatCurrency(curLineItem.Amount), FormatCurrency(curLineItem.Amount - curLineItem.AmountApplied), FormatCurrency(curLineItem.Amount - curLineItem.AmountApplied))
 
-                ' Only VendorCredit lines are shown in red. ManualVendorCredit lines still
-                ' subtract in LoadPayment.
+                ' Only VendorCredit lines are shown in red, and only they subtract in LoadPayment.
                 If curLineItem.VendorCredit Then
                     curRow.DefaultCellStyle.ForeColor = Color.Red
                 End If
