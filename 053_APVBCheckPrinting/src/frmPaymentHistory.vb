@@ -156,6 +156,7 @@ Public Class frmPaymentHistory
                 If f.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                     'Do Nothing 
                 End If
+                f.Dispose()
             Else
 
                 Dim f As frmViewPayment
@@ -169,12 +170,13 @@ Public Class frmPaymentHistory
                 f.Invoice = curInvoice
                 f.Payment = dgMain.SelectedRows(0).Tag
                 f.LoadPayment(oPayment.PaymentID)
-                ' The reload flag is written only when the dialog returns OK. A later OK with no
-                ' void sets it back to False.
+                ' The reload flag is written only when the dialog returns OK. Once a void sets it,
+                ' it stays True.
                 If f.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                     bNeedToSaveInvoice = f.NeedToSaveInvoice
-                    bNeedToReloadLineItems = f.PaymentVoided
+                    bNeedToReloadLineItems = bNeedToReloadLineItems Or f.PaymentVoided
                 End If
+                f.Dispose()
 
             End If
             ' Rows are rebuilt after the dialog because the payment may have changed or been
@@ -215,9 +217,11 @@ Public Class frmPaymentHistory
         End If
 
         If Not ShowEmptyText Then
-            e.Graphics.DrawString("No Payments Have Been Made On This Invoice", _
-                                  New Font("Tahoma", 10, FontStyle.Regular), _
-                                  Brushes.Blue, 6, 26)
+            Using fnt As New Font("Tahoma", 10, FontStyle.Regular)
+                e.Graphics.DrawString("No Payments Have Been Made On This Invoice", _
+                                      fnt, _
+                                      Brushes.Blue, 6, 26)
+            End Using
         End If
 
     End Sub
