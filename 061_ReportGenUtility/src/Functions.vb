@@ -50,6 +50,13 @@ Public Module Functions
     Public Delegate Sub ShowReportViewer_Delegate(ro As CommonClasses.ReportBase, bShowSendLetterButton As Boolean)
     Public Sub ShowReportViewer_ThreadSafe(ro As CommonClasses.ReportBase, Optional bShowSendLetterButton As Boolean = False)
         If msrv Is Nothing Then
+            ' With no viewer yet, create it on the UI thread of an open form when called from
+            ' another thread.
+            If System.Windows.Forms.Application.OpenForms.Count > 0 AndAlso System.Windows.Forms.Application.OpenForms(0).InvokeRequired Then
+                Dim dNew As New ShowReportViewer_Delegate(AddressOf ShowReportViewer_ThreadSafe)
+                System.Windows.Forms.Application.OpenForms(0).Invoke(dNew, New Object() {ro, bShowSendLetterButton})
+                Return
+            End If
             msrv = New frmSuperReportViewer("")
         End If
         If msrv.InvokeRequired Then
