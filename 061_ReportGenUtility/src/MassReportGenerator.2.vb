@@ -233,7 +233,10 @@ Partial Public Class MassReportGenerator
                             ' Otherwise ds has no tables.
                             If rg.EmailAddresses.Contains("[") Then
                                 sqlStr = "EXEC GetClientContactGroupsAndEmailAddresses " & xNullFunctions.iNull(cmro.ClientID, 1)
-                                Globals.DT.SelectFill(sqlStr, "CGE", ds, erMsgArr)
+                                If Not Globals.DT.SelectFill(sqlStr, "CGE", ds, erMsgArr) OrElse ds.Tables.Count < 2 Then
+                                    erMsg = If(erMsgArr <> "", erMsgArr, "Contact group email addresses could not be loaded for " & cmro.ClientShortName & ".")
+                                    Return False
+                                End If
                             End If
 
                             For i As Integer = 0 To arEmail.Length - 1
