@@ -334,7 +334,8 @@ Partial Public Class MassReportGenerator
                     End If
                     doc.Save(sFilePath)
                 Catch ex As Exception
-                    MsgBox(ex.Message)
+                    erMsg = ex.Message
+                    Return False
                 End Try
 
                 Try
