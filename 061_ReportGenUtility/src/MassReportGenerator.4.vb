@@ -125,9 +125,13 @@ Partial Public Class MassReportGenerator
 
         Try
             Try
-                sFilePath = inputFolderPath & "report" & Date.Today.Day & Date.Today.Month & Date.Today.Year & Date.Now.Hour & Date.Now.Minute & Date.Now.Second & Date.Now.Millisecond & Date.Now.Ticks & gUsr.RefID & ".pdf"
-                If IO.File.Exists(sFilePath) Then
-                    IO.File.Delete(sFilePath)
+                If bUserFriendly AndAlso GenerateUserFriendlyReportName(sFilePath, 0, rb, erMsg) Then
+                    sFilePath = inputFolderPath & Path.GetFileName(sFilePath)
+                Else
+                    sFilePath = inputFolderPath & "report" & Date.Today.Day & Date.Today.Month & Date.Today.Year & Date.Now.Hour & Date.Now.Minute & Date.Now.Second & Date.Now.Millisecond & Date.Now.Ticks & gUsr.RefID & ".pdf"
+                    If IO.File.Exists(sFilePath) Then
+                        IO.File.Delete(sFilePath)
+                    End If
                 End If
 
                 Dim report As New EO.Pdf.PdfDocument
