@@ -53,13 +53,14 @@ Partial Public Class MassReportGenerator
 
                             Dim stat As Boolean
 
-                            ' The name is built from date and time parts, the tick count and the
-                            ' user RefID, joined with no separators. Only the tick count keeps
+                            ' The name is built from date and time parts, the tick count, a new
+                            ' GUID and the user RefID, joined with no separators. The GUID keeps
                             ' names from one call to the next apart.
-                            Dim filename As String = reportdir & "report" & Date.Today.Day & Date.Today.Month & Date.Today.Year & DateTime.Now.Hour & DateTime.Now.Minute & DateTime.Now.Second & DateTime.Now.Millisecond & DateTime.Now.Ticks & SharedObjects.Globals.gUsr.RefID & ".pdf"
+                            Dim filename As String = reportdir & "report" & Date.Today.Day & Date.Today.Month & Date.Today.Year & DateTime.Now.Hour & DateTime.Now.Minute & DateTime.Now.Second & DateTime.Now.Millisecond & DateTime.Now.Ticks & System.Guid.NewGuid().ToString("N") & SharedObjects.Globals.gUsr.RefID & ".pdf"
                             Dim BinaryFileData() As Byte = Nothing
 
                             stat = Globals.DT.DownloadObject(BinaryFileData, "Documents", "DocumentID", "DocBlob", DirectCast(doc, CommonClasses.Document).ID, erMsg)
+                            If Not stat Then Return False
                             ' If the download returns no bytes, this document adds no entries to
                             ' any of the lists.
                             If Not BinaryFileData Is Nothing AndAlso BinaryFileData.Length > 0 Then
@@ -108,6 +109,8 @@ Partial Public Class MassReportGenerator
                                     ' Centres the stamp by pixel size. For example, a 1200 px wide
                                     ' check and a 400 px stamp give x = 400.
                                     gfx.DrawImage(imb, CInt((pm.Image.Width - imb.Width) / 2), CInt((pm.Image.Height - imb.Height) / 2))
+                                    gfx.Dispose()
+                                    imb.Dispose()
                                     ms = New System.IO.MemoryStream
                                     pm.Image.Save(ms, System.Drawing.Imaging.ImageFormat.Jpeg)
                                     Dim img() As Byte = ms.ToArray
@@ -141,11 +144,18 @@ Partial Public Class MassReportGenerator
                                     ' example, a 1200 x 500 image becomes 600 x 250.
                                     imgContent.GfxMatrix.Scale(scale, scale * (jpg.Height / jpg.Width))
                                     pagetoadd.Contents.Add(imgContent)
-                                    p.Save(filename)
+                                    Try
+                                        p.Save(filename)
+                                    Catch
+                                        jpg.Dispose()
+                                        File.Delete(jpgfilename)
+                                        Throw
+                                    End Try
                                     pdfReports.Add(New PDFReportObject(filename, "Payment Image"))
                                     arFilestoDelete.Add(filename)
                                     arLandscape.Add(False)
                                     jpg.Dispose()
+                                    File.Delete(jpgfilename)
                                     jpg = Nothing
                                     img2 = Nothing
                                     imgContent = Nothing
