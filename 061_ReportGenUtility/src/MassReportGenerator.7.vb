@@ -102,11 +102,11 @@ Partial Public Class MassReportGenerator
         Try
             Try
                 Dim arDocs(arPaths.Count - 1) As PdfDocument
-                For Each PdfPath As String In arPaths
-                    Dim PdfDoc As New PdfDocument(PdfPath)
+                For i As Integer = 0 To arPaths.Count - 1
+                    Dim PdfDoc As New PdfDocument(CStr(arPaths(i)))
                     ' Each document goes into the slot matching its position in arPaths, so
                     ' pages are merged in list order.
-                    arDocs(arPaths.IndexOf(PdfPath)) = PdfDoc
+                    arDocs(i) = PdfDoc
                 Next
                 Dim docMerged As PdfDocument = PdfDocument.Merge(arDocs)
                 docMerged.Save(mergeDocPath)
@@ -243,11 +243,16 @@ Public Class WKHTMLPDFConverter
         Dim methodTimer As Stopwatch = Stopwatch.StartNew()
         Try
             Try
-                Dim htmlFilePath As String = Path.GetTempFileName & ".html"
-                File.WriteAllText(htmlFilePath, htmlData)
-                ' Passing True makes the overload delete the temporary HTML file once
-                ' conversion ends.
-                HTMLToPdf(htmlFilePath, pdfFilePath, True)
+                Dim tempBaseFilePath As String = Path.GetTempFileName
+                Dim htmlFilePath As String = tempBaseFilePath & ".html"
+                Try
+                    File.WriteAllText(htmlFilePath, htmlData)
+                    ' Passing True makes the overload delete the temporary HTML file once
+                    ' conversion ends.
+                    HTMLToPdf(htmlFilePath, pdfFilePath, True)
+                Finally
+                    File.Delete(tempBaseFilePath)
+                End Try
             Catch ex As Exception
                 Throw
             End Try
@@ -265,8 +270,9 @@ Public Class WKHTMLPDFConverter
         MethodTimeLogger.Enter(currentMethod, "Reports.Run Report Group", False)
         Dim methodTimer As Stopwatch = Stopwatch.StartNew()
         Try
+            Dim tempPdfReservedPath As String = Nothing
             Try
-                Dim p As New Process()
+                Using p As New Process()
                 ' This path is relative, so the wkhtml folder has to be found from wherever
                 ' the process resolves relative paths.
                 Dim appPath As String = "wkhtml\"
@@ -281,7 +287,8 @@ Public Class WKHTMLPDFConverter
                 ' Only the file name is kept, so the converter writes into the current
                 ' directory it inherits. The move below reads from that same relative
                 ' location.
-                Dim tempPdfOutputFilePath As String = Path.GetFileName(Path.GetTempFileName)
+                tempPdfReservedPath = Path.GetTempFileName
+                Dim tempPdfOutputFilePath As String = Path.GetFileName(tempPdfReservedPath)
                 p.StartInfo.FileName = appPath
                 ' Paths are quoted so that spaces survive. Local file access lets the page
                 ' load images and styles from disk.
@@ -305,6 +312,7 @@ Public Class WKHTMLPDFConverter
                 ' choose a fresh target or delete the old one first. The PDF is only moved
                 ' after a zero exit code.
                 File.Move(tempPdfOutputFilePath, pdfFilePath)
+                End Using
             Catch ex As Exception
                 Throw
             Finally
@@ -312,6 +320,9 @@ Public Class WKHTMLPDFConverter
                 ' outlives the call.
                 If eraseHtmlFileAfterConversion Then
                     File.Delete(htmlFilePath)
+                End If
+                If tempPdfReservedPath IsNot Nothing Then
+                    File.Delete(tempPdfReservedPath)
                 End If
             End Try
         Catch ex As Exception
