@@ -86,14 +86,13 @@ Public Class frmSelectClientWebDocumentFolder
             Dim cNode As New TreeNode(sText)
             Dim isGlobal As Boolean = xNullFunctions.bNull(grow("IsGlobal"), 0, True)
 
-            If xNullFunctions.bNull(grow("Show"), 0, True) Then
+            If Not xNullFunctions.bNull(grow("Show"), 0, True) Then cNode.NodeFont = New Font(tvMain.Font, FontStyle.Strikeout)
                 cNode.ImageIndex = xNullFunctions.iNull(grow("CategoryType"), 0, True)
                 cNode.SelectedImageIndex = xNullFunctions.iNull(grow("CategoryType"), 0, True)
                 cNode.Tag = grow
 
                 Call LoadSubNodes(xNullFunctions.iNull(grow("CategoryID"), 0, True), cNode)
                 pn.Nodes.Add(cNode)
-            End If
         Next
     End Sub
 
