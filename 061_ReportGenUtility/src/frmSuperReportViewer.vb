@@ -35,6 +35,7 @@ Public Class frmSuperReportViewer
         Public Property ExportToPDFButtonVisible As Boolean
         Public Property ExportToExcelButtonVisible As Boolean
         Public Property ExportToWebButtonVisible As Boolean
+        Public Property UseWKHTML As Boolean
     End Class
 
 
@@ -144,7 +145,7 @@ Public Class frmSuperReportViewer
             End If
         Else
             'The report isn't a file, but is present in the table as html.
-            mReportSize = mRB.ReportHTML.Length
+            mReportSize = Len(mRB.ReportHTML)
             If mReportSize >= mMaxReportDisplay Then
                 Dim iResult As MsgBoxResult = MsgBox(mReportTooBigWarningString, MsgBoxStyle.YesNo, Title:="Report Preview")
                 If iResult = MsgBoxResult.Yes Then
@@ -159,9 +160,10 @@ Public Class frmSuperReportViewer
 
 
         ' This flag is form-wide and only this overload sets it, so it reflects the ReportBase
-        ' page added last. Every PDF, portal and email export reads it for whichever tab is
-        ' selected.
+        ' page added last. Each page keeps its own copy, which the PDF, portal and email exports
+        ' read for the selected tab.
         mUseWKHTML = (mReportSize >= mMaxReportExport)
+        oPage.UseWKHTML = mUseWKHTML
         wb.AllowNavigation = True
         wb.IsWebBrowserContextMenuEnabled = True
         pvReports.SelectedTabPage = tp
@@ -335,6 +337,11 @@ Public Class frmSuperReportViewer
         End If
     End Function
 
+    Private Function UseWKHTMLFor(ByVal tp As XtraTabPage) As Boolean
+        If tp IsNot Nothing AndAlso TypeOf tp.Tag Is PageAttributes Then Return CType(tp.Tag, PageAttributes).UseWKHTML
+        Return mUseWKHTML
+    End Function
+
     'monitors each new page navigated to by a webbrowser object
     'If the url is not blank (i.e. a user clicked on a link in the html being displayed),
     'the navigation is cancelled and the url is passed on through Link_Clicked.
@@ -505,7 +512,7 @@ Public Class frmSuperReportViewer
                 rb = rbLocal
                 Dim prg As New MassReportGenerator
                 Dim sFilePath As String = ""
-                If Not prg.ConvertReportToPDF(sFilePath, rb, sErr, True, mUseWKHTML) Then
+                If Not prg.ConvertReportToPDF(sFilePath, rb, sErr, True, UseWKHTMLFor(tp)) Then
                     MsgBox(sErr, MsgBoxStyle.OkOnly + MsgBoxStyle.Information, Title:=gBrandName)
                     Exit Sub
                 End If
@@ -574,7 +581,7 @@ Public Class frmSuperReportViewer
                 ' A report already stored as a PDF is uploaded as it is; anything else is
                 ' converted first.
                 If Not rb.HtmlFileName.EndsWith(".pdf", StringComparison.InvariantCultureIgnoreCase) Then
-                    If Not prg.ConvertReportToPDF(sFilePath, rb, sErr, True, mUseWKHTML) Then
+                    If Not prg.ConvertReportToPDF(sFilePath, rb, sErr, True, UseWKHTMLFor(tp)) Then
                         MsgBox(sErr, MsgBoxStyle.OkOnly + MsgBoxStyle.Information, Title:=gBrandName)
                         Exit Sub
                     End If
@@ -589,8 +596,12 @@ Public Class frmSuperReportViewer
         End Try
 
         'Selected the folder to upload to
-        Dim fld As New frmCaliberWebFolder(rb.ClientID, rb.ClientName, rb.ReportTitle)
-        If fld.ShowDialog() = Windows.Forms.DialogResult.OK Then
+        Dim fld As frmCaliberWebFolder = Nothing
+        Dim dr As Windows.Forms.DialogResult = CType(Me.Invoke(New Func(Of Windows.Forms.DialogResult)(Function()
+                                                                                                          fld = New frmCaliberWebFolder(rb.ClientID, rb.ClientName, rb.ReportTitle)
+                                                                                                          Return fld.ShowDialog(mPrgDlg)
+                                                                                                      End Function)), Windows.Forms.DialogResult)
+        If dr = Windows.Forms.DialogResult.OK Then
             Dim iCatID As Integer = fld.WebCategoryID
             Dim sDocTitle As String = fld.DocumentTitle
             Dim sStrDir As String = fld.Folder
@@ -620,7 +631,11 @@ Public Class frmSuperReportViewer
                 '@WebCategoryID int,
                 '@Resale bit
                 sSQL = "EXEC SaveWebDocRecord " & xNullFunctions.iNull(doc.ID, 1, True) & ", " & xNullFunctions.iNull(rb.ClientID, 1, True) & ", " & xNullFunctions.iNull(iCatID, 1, True) & ", " & xNullFunctions.bNull(bResale, 1, True)
+                sErr = ""
                 Globals.DT.ExecuteSQL(sSQL, sErr, Nothing)
+                If sErr <> "" Then MsgBox(sErr, MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, Title:=gBrandName)
+            Else
+                MsgBox(sErr, MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, Title:=gBrandName)
             End If
 
         End If
@@ -633,7 +648,7 @@ Public Class frmSuperReportViewer
     End Sub
 
     Private Sub pvReports_CloseButtonClick(ByVal sender As Object, ByVal e As EventArgs) Handles pvReports.CloseButtonClick
-        Dim tp As XtraTabPage = Me.pvReports.SelectedTabPage
+        Dim tp As XtraTabPage = CType(CType(e, DevExpress.XtraTab.ViewInfo.ClosePageButtonEventArgs).Page, XtraTabPage)
         pvReports.TabPages.Remove(tp)
 
     End Sub
@@ -682,7 +697,7 @@ Public Class frmSuperReportViewer
                     Dim prg As New MassReportGenerator
                     Dim sFilePath As String = ""
                     If Not rb.HtmlFileName.EndsWith(".pdf", StringComparison.InvariantCultureIgnoreCase) Then
-                        If Not prg.ConvertReportToPDF(sFilePath, rb, sErr, True, mUseWKHTML) Then
+                        If Not prg.ConvertReportToPDF(sFilePath, rb, sErr, True, UseWKHTMLFor(tp)) Then
                             MsgBox(sErr, MsgBoxStyle.OkOnly + MsgBoxStyle.Information, Title:=gBrandName)
                             Exit Sub
                         End If
@@ -711,7 +726,7 @@ Public Class frmSuperReportViewer
                                 Exit Sub
                             End If
                         End If
-                        Dim eml As MailMessage = New MailMessage()
+                        Using eml As MailMessage = New MailMessage()
                         ' MailAddress throws on a malformed address; the Catch below shows its
                         ' message.
                         eml.From = New MailAddress(sFromEmail)
@@ -750,6 +765,7 @@ Public Class frmSuperReportViewer
                         ' Opens the saved .eml with the program the shell associates with that
                         ' extension, where the user finishes and sends it.
                         Process.Start(sEmlPath)
+                        End Using
                     End If
                 End If
 
@@ -861,9 +877,10 @@ Public Class frmSuperReportViewer
         LoadSettings()
         Dim sFromEmail As String = ""
         If mFRVSettings IsNot Nothing Then sFromEmail = mFRVSettings.FromEmail
-        Dim sTmp As String = InputBox("Enter email to send report from.", sFromEmail)
+        Dim sTmp As String = InputBox("Enter email to send report from.", "Enter Email Address", sFromEmail)
         If sTmp <> "" Then
             sFromEmail = sTmp
+            If mFRVSettings Is Nothing Then mFRVSettings = New SRVSettings
             mFRVSettings.FromEmail = sFromEmail
             SaveSettings()
         End If

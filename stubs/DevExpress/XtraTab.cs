@@ -126,7 +126,7 @@ namespace DevExpress.XtraTab
             if (tabPageWidth > 0) { SizeMode = TabSizeMode.Fixed; ItemSize = new Size(tabPageWidth, ItemSize.Height); }
             else SizeMode = headerAutoFill == DefaultBoolean.True ? TabSizeMode.FillToRight : TabSizeMode.Normal;
         }
-        /// <summary>Raised, with the tab selected, by a middle click on a tab header or its right-click "Close", when HeaderButtons holds Close.</summary>
+        /// <summary>Raised, with the tab in its ClosePageButtonEventArgs, by a middle click on a tab header or its right-click "Close", when HeaderButtons holds Close.</summary>
         public event EventHandler CloseButtonClick;
         protected override void OnMouseUp(MouseEventArgs e)
         {
@@ -138,7 +138,7 @@ namespace DevExpress.XtraTab
                 var page = base.TabPages[i] as XtraTabPage;
                 var closable = page?.ShowCloseButton == DefaultBoolean.True || (page?.ShowCloseButton != DefaultBoolean.False && (HeaderButtons & TabButtons.Close) != 0);
                 if (!closable) return;
-                void Close() { SelectedTabPage = page; CloseButtonClick?.Invoke(this, EventArgs.Empty); }
+                void Close() => CloseButtonClick?.Invoke(this, new ViewInfo.ClosePageButtonEventArgs(page));
                 if (e.Button == MouseButtons.Middle) Close();
                 else { var m = new ContextMenuStrip(); m.Items.Add("Close", null, (s, a) => Close()); m.Show(this, e.Location); }
                 return;
@@ -192,5 +192,14 @@ namespace DevExpress.XtraTab
             var prev = current; current = now;
             SelectedPageChanged?.Invoke(this, new TabPageChangedEventArgs(prev, now));
         }
+    }
+}
+namespace DevExpress.XtraTab.ViewInfo
+{
+    /// <summary>The arguments of CloseButtonClick: the tab whose header was closed.</summary>
+    public class ClosePageButtonEventArgs : EventArgs
+    {
+        public ClosePageButtonEventArgs(XtraTabPage page) { Page = page; }
+        public XtraTabPage Page { get; }
     }
 }
