@@ -136,7 +136,7 @@ Public Class ARCProcessX
         Select Case st.State
           Case Enums.ObjectStates.NEW_, Enums.ObjectStates.MODIFIED
             If st.State = Enums.ObjectStates.NEW_ Then st.ProcessID = mProcessID
-            st.Save(eMsg)
+            If Not st.Save(eMsg) Then Return False
           ' Deleted stages are collected here and removed after the loop, because removing from
           ' mStages inside For Each would throw an exception.
           Case Enums.ObjectStates.DELETED
@@ -154,11 +154,17 @@ Public Class ARCProcessX
       ' Links for ClientID 0 are replaced as a set: delete them, then insert the current list.
       ' Client-specific links are not touched. A duplicate ID in the list is inserted twice.
       sql = "DELETE FROM ARC_LinkProcessToSubmissionType WHERE ProcessID = " & xNullFunctions.iNull(mProcessID, 1, True) & " AND ClientID = 0"
-      DT.ExecuteSQL(sql, eMsg, Nothing)
+      If Not DT.ExecuteSQL(sql, eMsg, Nothing) Then
+        MsgBox(eMsg, MsgBoxStyle.Exclamation, "Save Error")
+        Return False
+      End If
 
       For Each t As Integer In mSubmissionTypes
         sql = "INSERT INTO ARC_LinkProcessToSubmissionType (ProcessID, ClientID, SubmissionTypeID) VALUES (" & xNullFunctions.iNull(mProcessID, 1, True) & ", 0, " & xNullFunctions.iNull(t, 1, True) & ")"
-        DT.ExecuteSQL(sql, eMsg, Nothing)
+        If Not DT.ExecuteSQL(sql, eMsg, Nothing) Then
+          MsgBox(eMsg, MsgBoxStyle.Exclamation, "Save Error")
+          Return False
+        End If
       Next
 
       Return True
