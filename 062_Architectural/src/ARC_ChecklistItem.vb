@@ -175,7 +175,8 @@ Public Class ARC_ChecklistItem
     ' Sets IsDeleted instead of deleting the row, and stamps the database server's time. The
     ' object's State and ID are left as they were.
     sql = "UPDATE ARC_ChecklistItems SET IsDeleted = 1, LastModified = GETDATE(), ModifiedBy = " & xNullFunctions.iNull(gUsr.RefID, 1, True) & " WHERE ChecklistItemID = " & xNullFunctions.iNull(mChecklistItemID, 1, True)
-    ' Any error text from DT.Update stays in the local eMsg and does not reach the caller.
+    ' Any error text from DT.Update is shown in a message box.
     DT.Update(sql, eMsg)
+    If eMsg <> "" Then MsgBox(eMsg, MsgBoxStyle.Exclamation, "Delete Error")
   End Sub
 End Class
