@@ -225,9 +225,10 @@ Public Class Fee
     sql = ""
 
     ' Sets IsDeleted instead of deleting the row. The object's State is unchanged, and the error
-    ' text from DT.Update is not returned.
+    ' text from DT.Update is shown in a message box.
     sql = "UPDATE ARC_Fees SET IsDeleted = 1, LastModified = GETDATE(), ModifiedBy = " & xNullFunctions.iNull(gUsr.RefID, 1, True) & " WHERE FeeID = " & xNullFunctions.iNull(mFeeID, 1, True)
     DT.Update(sql, eMsg)
+    If eMsg <> "" Then MsgBox(eMsg, MsgBoxStyle.Exclamation, "Delete Error")
   End Sub
 
 End Class
