@@ -336,7 +336,7 @@ Public Class Stage
         Get
             Dim vals() As String
             mlistOtherStages.Clear()
-            vals = mOtherStages.Split("|"c)
+            vals = If(mOtherStages, "").Split(New Char() {"|"c}, StringSplitOptions.RemoveEmptyEntries)
             For i As Integer = 0 To vals.Length - 1
                 ' Each piece goes through iNull rather than a direct integer conversion.
                 mlistOtherStages.Add(iNull(vals(i)))
@@ -713,6 +713,7 @@ Public Class Stage
             End If
 
             mState = ObjectStates.Unmodified
+            Dim ok As Boolean = True
 
             ' Deleted items are collected here and removed after the loop. Removing from a List
             ' inside For Each throws an InvalidOperationException.
@@ -726,7 +727,7 @@ Public Class Stage
                         f.ProcessID = mProcessID
                         ' Every child save shares the same eMsg. A later message can overwrite an
                         ' earlier one.
-                        f.Save(eMsg)
+                        If Not f.Save(eMsg) Then ok = False
                     Case ObjectStates.Deleted
                         f.Delete()
                         killFees.Add(f)
@@ -744,14 +745,17 @@ Public Class Stage
                     Case ObjectStates.Modified, ObjectStates.Created
                         t.StageID = mStageID
                         t.ProcessID = mProcessID
-                        t.Save(eMsg)
+                        If Not t.Save(eMsg) Then
+                            ok = False
+                            Continue For
+                        End If
                     Case ObjectStates.Deleted
                         t.Delete()
                         killTemplates.Add(t)
                     Case ObjectStates.Unmodified
                 End Select
                 ' Templates, documents and checklist items are reset to Unmodified after this
-                ' pass, whatever their result.
+                ' pass, unless their save failed.
                 t.State = ObjectStates.Unmodified
             Next
 
@@ -765,7 +769,10 @@ Public Class Stage
                     Case ObjectStates.Modified, ObjectStates.Created
                         d.StageID = mStageID
                         d.ProcessID = mProcessID
-                        d.Save(eMsg)
+                        If Not d.Save(eMsg) Then
+                            ok = False
+                            Continue For
+                        End If
                     Case ObjectStates.Deleted
                         d.Delete()
                         killDocuments.Add(d)
@@ -784,7 +791,10 @@ Public Class Stage
                     Case ObjectStates.Modified, ObjectStates.Created
                         c.StageID = mStageID
                         c.ProcessID = mProcessID
-                        c.Save(eMsg)
+                        If Not c.Save(eMsg) Then
+                            ok = False
+                            Continue For
+                        End If
                     Case ObjectStates.Deleted
                         c.Delete()
                         killChecklistItems.Add(c)
@@ -797,9 +807,10 @@ Public Class Stage
                 mChecklistItems.Remove(d)
             Next
 
-            ' True reports only the stage row's save. Results of the child saves are not checked
-            ' here.
-            Return True
+            ' True reports that the stage row and every child save succeeded. Otherwise the stage
+            ' stays Modified, so the next process save tries its failed children again.
+            If Not ok Then mState = ObjectStates.Modified
+            Return ok
         Else
             ' The error is shown to the user here, so callers need not show eMsg again.
             MsgBox(eMsg, MsgBoxStyle.Exclamation, "Save Error")
