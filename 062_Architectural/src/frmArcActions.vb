@@ -452,7 +452,7 @@ Public Class frmArcActions
                 Dim row As Integer = 0
                 ' The row handle is used as an index into mStage.Steps, so grid order must match
                 ' Steps order. Both handle 0 and no focus put the step first.
-                If gvSteps.FocusedRowHandle <> 0 Then 'if focused rowhandle =0 nothing is highlighted exit loop and insert it at first position in grid control
+                If gvSteps.FocusedRowHandle > 0 Then 'if focused rowhandle =0 nothing is highlighted exit loop and insert it at first position in grid control
                     row = gvSteps.FocusedRowHandle
                 End If
                 arcstep1.GridFriendlyObject.Selected = True
