@@ -94,7 +94,7 @@ Public Class frmArcStage
         mApprovalStageExists = bHasApprovalStage
         mRejectionStageExists = bHasRejectionStage
 
-        ' Only this constructor records the original type.
+        ' Record the original type.
         mIsApprovalStage = arcs.ApprovalStage
         mIsRejectionStage = arcs.RejectionStage
 
@@ -165,6 +165,9 @@ Public Class frmArcStage
         mRejectionStageExists = bHasRejectionStage
         mClientMode = clientMode
         mClientID = iClientID
+
+        mIsApprovalStage = arcs.ApprovalStage
+        mIsRejectionStage = arcs.RejectionStage
 
         gvSteps.ActiveFilterEnabled = False
         gvSteps.FocusRectStyle = DevExpress.XtraGrid.Views.Grid.DrawFocusRectStyle.RowFullFocus
@@ -246,6 +249,7 @@ Public Class frmArcStage
         If frm.ShowDialog = DialogResult.OK Then
             ReloadSteps()
         End If
+        frm.Dispose()
     End Sub
     Private Sub EditStep()
         ' A negative handle means no data row is focused, so nothing happens.
@@ -256,6 +260,7 @@ Public Class frmArcStage
             If frm.ShowDialog = DialogResult.OK Then
                 ReloadSteps()
             End If
+            frm.Dispose()
         End If
     End Sub
 
@@ -509,7 +514,7 @@ Public Class frmArcStage
                 Dim iIndex As Integer = 0
 
                 ' The new step is inserted at the focused row's position in the stage's step list.
-                If gvSteps.FocusedRowHandle <> 0 Then
+                If gvSteps.FocusedRowHandle > 0 Then
                     iIndex = gvSteps.FocusedRowHandle
                 End If
 
@@ -517,10 +522,11 @@ Public Class frmArcStage
                 mArcStage.Steps.Insert(iIndex, newStep)
 
             End If
+            frm.Dispose()
             ' Runs whether or not the dialog returned OK.
             ReloadSteps()
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
         End Try
     End Sub
 
