@@ -75,6 +75,7 @@ Public Class frmArcTypes
             ' Deleting is done by saving the type with IsDeleted set. The item stays in the list
             ' if the save fails.
             If Not arType.Save(sError) Then
+                arType.IsDeleted = False
                 MsgBox(sError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                 Return
             End If
