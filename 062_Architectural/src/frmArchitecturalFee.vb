@@ -118,6 +118,7 @@ Public Class frmArchitecturalFee
 
         Dim f As New frmConfigureArchitecturalFeeTypes
         f.ShowDialog()
+        f.Dispose()
 
         ' Reload so that types added or changed in the configuration dialog appear here.
         LoadFeeTypes()
