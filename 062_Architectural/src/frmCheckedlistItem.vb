@@ -196,7 +196,10 @@ Public Class frmCheckedlistItem
         Dim sSQL As String = ""
         '4 is for architectural
         sSQL = "EXEC LoadFieldCodes 4"
-        Globals.DT.SelectFill(sSQL, "FC", ds, sErr)
+        If Not Globals.DT.SelectFill(sSQL, "FC", ds, sErr) Then
+            MsgBox(sErr, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            Exit Function
+        End If
         ' Both lists get the same codes, one for the homeowner template and one for the committee
         ' template.
         For Each dR As DataRow In ds.Tables("FC").Rows
@@ -415,8 +418,9 @@ Public Class frmCheckedlistItem
     ''' </summary>
     Private Sub btnConfigureTypes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnConfigureTypes.Click
         Try
-            Dim frm As New frmSelecttypes(mStep)
-            frm.ShowDialog()
+            Using frm As New frmSelecttypes(mStep)
+                frm.ShowDialog()
+            End Using
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
         End Try
