@@ -129,7 +129,7 @@ Partial Class frmChecklistItem
         Me.cboRequirementTypes.MaxDropDownItems = 7
         Me.cboRequirementTypes.Name = "cboRequirementTypes"
         Me.cboRequirementTypes.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
-        Me.cboRequirementTypes.Properties.Items.AddRange(New Object() {"None", "Overall Approval", "Stage Approval", "Stage Consideration", "Stage Rejection", "Overall Rejection", "Final Acceptance", "None", "Overall Approval", "Stage Approval", "Stage Consideration", "Stage Rejection", "Overall Rejection", "Final Acceptance"})
+        Me.cboRequirementTypes.Properties.Items.AddRange(New Object() {"None", "Overall Approval", "Stage Approval", "Stage Consideration", "Stage Rejection", "Overall Rejection", "Final Acceptance"})
         Me.cboRequirementTypes.Size = New System.Drawing.Size(170, 20)
         Me.cboRequirementTypes.Sorted = False
         Me.cboRequirementTypes.TabIndex = 5
@@ -157,7 +157,7 @@ Partial Class frmChecklistItem
         Me.cboResponsibleParties.MaxDropDownItems = 7
         Me.cboResponsibleParties.Name = "cboResponsibleParties"
         Me.cboResponsibleParties.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
-        Me.cboResponsibleParties.Properties.Items.AddRange(New Object() {"Owner", "Management Company / Manager", "Board", "ARC Committee", "Legal", "Local Government", "Vendor", "Other", "Owner", "Management Company / Manager", "Board", "ARC Committee", "Legal", "Local Government", "Vendor", "Other"})
+        Me.cboResponsibleParties.Properties.Items.AddRange(New Object() {"Owner", "Management Company / Manager", "Board", "ARC Committee", "Legal", "Local Government", "Vendor", "Other"})
         Me.cboResponsibleParties.Size = New System.Drawing.Size(204, 20)
         Me.cboResponsibleParties.Sorted = False
         Me.cboResponsibleParties.TabIndex = 7
