@@ -84,6 +84,8 @@ Public Class frmConfigureArchitecturalFeeTypes
 
         End If
 
+        feeType.Dispose()
+
     End Sub
 
     Private Sub Edit()
@@ -103,6 +105,8 @@ Public Class frmConfigureArchitecturalFeeTypes
                 Me.lstFeeTypes.Items.Add(feeType.FeeType)
 
             End If
+
+            feeType.Dispose()
 
         End If
 
