@@ -219,7 +219,7 @@ Public Class frmProcesses
             Dim sError As String = ""
 
             'save
-            ACP.Save(sError)
+            If Not ACP.Save(sError) Then Exit Sub
 
             Dim co As New SharedObjects.ComboObj(ACP.ProcessID, ACP.Name)
             co.Tag = ACP
@@ -594,7 +594,7 @@ Public Class frmProcesses
         End If
 
         If Me.lstProcesses.SelectedItem IsNot Nothing Then
-            curProcess = Me.lstProcesses.SelectedItem.Value
+            curProcess = Me.lstProcesses.SelectedItem.Tag
         Else
             curProcess = Nothing
         End If
