@@ -63,6 +63,7 @@ Public Class frmSelectDocument
         End If
 
         UploadFile()
+        If mDocumentID = 0 Then Exit Sub
         ' Set only after the upload, so the caller can read DocumentID once the modal dialog
         ' closes.
         DialogResult = DialogResult.OK
@@ -90,11 +91,14 @@ Public Class frmSelectDocument
         docPDF.DocPath = txtFile.Text
         docPDF.DocTitle = txtDocumentTitle.Text
         ' Text after the last dot, e.g. "plan.v2.pdf" gives "pdf".
-        docPDF.Extension = txtFile.Text.Substring(txtFile.Text.LastIndexOf(".") + 1)
+        docPDF.Extension = Path.GetExtension(txtFile.Text).TrimStart("."c)
         docPDF.ItemType = ObjectTypes.Document
         docPDF.ItemID = StageID
         docPDF.UploadDate = Now
-        docPDF.Save(New ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), sError)
+        If Not docPDF.Save(New ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), sError) Then
+            MsgBox("The document could not be saved.  " & sError, MsgBoxStyle.Exclamation, "Save Error")
+            Exit Sub
+        End If
         mDocumentID = docPDF.ID
     End Sub
 
