@@ -33,6 +33,8 @@ Public Class frmSelectTemplate
             For Each objRow As DataRow In objDS.Tables("AT").Rows
                 Me.cboTemplates.Items.Add(New ListItem(sNull(objRow.Item("Name")), iNull(objRow.Item("TemplateID"))))
             Next
+        Else
+            MsgBox("Unable to load architectural templates." & vbCrLf & strError, MsgBoxStyle.Critical, "Load Error")
         End If
         Me.cboTemplates.SelectedIndex = 0
     End Sub
