@@ -38,7 +38,7 @@ Public Class frmSelecttypes
                     clbArcTypes.SetItemChecked(0, True)
                 Else
                     ' The loop starts at 1 so the "Applies to All" entry keeps its state.
-                    For X As Integer = 1 To clbArcTypes.DataSource.Count - 1
+                    For X As Integer = 1 To clbArcTypes.ItemCount - 1
                         If mStep.AppliesToTypes.Contains(CType(clbArcTypes.DataSource(X), ComboObj).ID) Then
                             clbArcTypes.SetItemChecked(X, True)
                         Else
@@ -51,7 +51,7 @@ Public Class frmSelecttypes
                 If mStage.AppliesToAll Then
                     clbArcTypes.SetItemChecked(0, True)
                 Else
-                    For X As Integer = 1 To clbArcTypes.DataSource.Count - 1
+                    For X As Integer = 1 To clbArcTypes.ItemCount - 1
                         If mStage.AppliesToTypes.Contains(CType(clbArcTypes.DataSource(X), ComboObj).ID) Then
                             clbArcTypes.SetItemChecked(X, True)
                         Else
