@@ -117,9 +117,10 @@ Partial Public Class frmStage
                 AppendNode(tvNotificationArrival, "Documents", subType, "DocumentParent", False)
 
                 ' The departure branch gets the same value as its arrival counterpart.
-                AppendNode(tvNotificationDeparture, subTypeNode.Text, mHomeNodeDeparture, Nothing, True).Value = subTypeNode.Value
-                AppendNode(tvNotificationDeparture, "Templates", subType, "TemplateParent", False)
-                AppendNode(tvNotificationDeparture, "Documents", subType, "DocumentParent", False)
+                Dim depType As BMTreeViewNode = AppendNode(tvNotificationDeparture, subTypeNode.Text, mHomeNodeDeparture, Nothing, True)
+                depType.Value = subTypeNode.Value
+                AppendNode(tvNotificationDeparture, "Templates", depType, "TemplateParent", False)
+                AppendNode(tvNotificationDeparture, "Documents", depType, "DocumentParent", False)
             End If
         Next
 
