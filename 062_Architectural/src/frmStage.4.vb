@@ -347,6 +347,7 @@ Partial Public Class frmStage
                             ' Doc_42_tmp.pdf in use, then Doc_42(1)_tmp.pdf, then
                             ' Doc_42(2)_tmp.pdf.
                             tmpFileName = fileName.Replace("_tmp." & FileExtension, "(" & iCount.ToString & ")_tmp." & FileExtension)
+                            If tmpFileName = fileName Then tmpFileName = IO.Path.Combine(IO.Path.GetDirectoryName(fileName), IO.Path.GetFileNameWithoutExtension(fileName) & "(" & iCount.ToString & ")" & IO.Path.GetExtension(fileName))
                             iCount += 1
                         End Try
                     End While
