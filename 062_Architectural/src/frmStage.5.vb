@@ -43,6 +43,8 @@ Partial Public Class frmStage
 
 			File.WriteAllText(WordFilePath, documentRTF)
 
+			Try
+
 			Initialize_OfficeApplication()
 
 			Me.officeApplication.Visible = False
@@ -69,6 +71,17 @@ Partial Public Class frmStage
 				Me.officeApplication.ActiveDocument.Close(SaveChanges:=Word.WdSaveOptions.wdDoNotSaveChanges, OriginalFormat:=Missing.Value, RouteDocument:=Missing.Value)
 
 			End If
+
+			Catch
+				Try
+					If Me.officeApplication IsNot Nothing AndAlso Me.officeApplication.Documents.Count > 0 Then
+						Me.officeApplication.ActiveDocument.Close(SaveChanges:=Word.WdSaveOptions.wdDoNotSaveChanges, OriginalFormat:=Missing.Value, RouteDocument:=Missing.Value)
+					End If
+				Catch
+				End Try
+				File.Delete(WordFilePath)
+				Throw
+			End Try
 
 			' True only means no exception was thrown. It is still returned when no document
 			' opened or no PDF appeared.
@@ -149,7 +162,7 @@ Partial Public Class frmStage
 		' The home node has no parent, and nothing is added at that level. A selected submission
 		' type becomes the parent itself. A selected checklist item passes up to its submission
 		' type, so new items always land one level under a submission type.
-		If nChecklistNode.Parent Is Nothing Then
+		If nChecklistNode Is Nothing OrElse nChecklistNode.Parent Is Nothing Then
 			Exit Sub
 		Else
 			If nChecklistNode.Parent Is mHomeNodeChecklistItems Then
@@ -343,7 +356,7 @@ Partial Public Class frmStage
 				nSubmissionTypeNode = selectedNode
 
 
-			Else
+			ElseIf selectedNode.Parent IsNot Nothing Then
 				' A template node is selected here, so its grandparent is the submission type.
 				nSubmissionTypeID = CType(selectedNode.Parent.Parent.Value, Integer)
 				For Each lNode As BMTreeViewNode In selectedNode.Parent.Parent.Nodes
