@@ -45,9 +45,9 @@ Partial Public Class frmStage
         If sSenderName = "cmNotificationsAddDoc" Then
             Dim ndxSelected As BMTreeViewNode = tvSource.SelectedNode
             If Not ndxSelected Is Nothing Then
-                If ndxSelected.Parent Is Nothing Then
+                If ndxSelected.Parent Is Nothing OrElse ndxSelected.Parent Is ndxRoot Then
                     iSubmissionTypeID = CType(ndxSelected.Value, Integer)
-                    For Each ndxTemp As BMTreeViewNode In ndxRoot.Nodes
+                    For Each ndxTemp As BMTreeViewNode In ndxSelected.Nodes
                         If sNull(ndxTemp.Tag, 0, True) = "DocumentParent" Then
                             ndxParent = ndxTemp
                             Exit For
