@@ -193,7 +193,7 @@ Namespace ACHClassesCAN
                 Else
                     stringValue.Append(Functions.PadValue(mDiscDataField, 2))
                 End If
-                stringValue.Append(CStr(mAddendaRecordIndicator))
+                stringValue.Append(CStr(IIf(Record7s.Count > 0, "1", mAddendaRecordIndicator)))
                 ' The sequence number sits in a 7-character left-padded slot after the trace
                 ' prefix. An 8-character prefix therefore fills the 15-character trace field
                 ' exactly.
