@@ -338,12 +338,14 @@ Namespace ACHClassesCAN
                     For Each r6rec As Record6 In Me.Record6s
                         ' Only routing numbers longer than 7 characters reach the hash. The first
                         ' 8 digits after dashes are removed are added, so "123456789" adds
-                        ' 12345678. Any parse or Substring failure is swallowed, and that entry
-                        ' then adds nothing to the hash.
+                        ' 12345678. A parse or Substring failure ends the write with ermsg set
+                        ' and False returned.
                         If r6rec.HomeownersBankAccountRoutingNum.Length > 7 Then
                             Try
                                 BatchEntryRoutingNumber += Long.Parse(r6rec.HomeownersBankAccountRoutingNum.Replace("-", "").Substring(0, 8))
                             Catch ex As Exception
+                                ermsg = ex.Message
+                                Return False
                             End Try
                         End If
 
