@@ -443,13 +443,14 @@ Public Class ACHFileGeneration
                                                         ' RemainingBalance stays positive.
                                                         ubalRecord("Used") = "X"
                                                         ' RemainingBalance is written only for partial
-                                                        ' distributions on non-manual plans. It is Amount -
-                                                        ' TotalAP - ubalAmt - the stored RemainingBalance.
-                                                        ' Example: Amount 100, TotalAP 0, ubalAmt 50 and a
-                                                        ' stored 0 leave 50 open. Full distributions never
+                                                        ' distributions on non-manual plans. It starts at
+                                                        ' Amount - TotalAP - ubalAmt, and each later draw
+                                                        ' reduces the stored RemainingBalance by its ubalAmt.
+                                                        ' Example: Amount 100, TotalAP 0, ubalAmt 50 leave
+                                                        ' 50 open. Full distributions never
                                                         ' write it here.
                                                         If xNullFunctions.decNull(r("Distribution")) < 1 AndAlso Not xNullFunctions.bNull(r("IsManual")) Then
-                                                            ubalRecord("RemainingBalance") = xNullFunctions.decNull(ubalRecord("Amount")) - xNullFunctions.decNull(ubalRecord("TotalAP")) - ubalAmt - xNullFunctions.decNull(ubalRecord("RemainingBalance"))
+                                                            ubalRecord("RemainingBalance") = If(IsDBNull(ubalRecord("RemainingBalance")), xNullFunctions.decNull(ubalRecord("Amount")) - xNullFunctions.decNull(ubalRecord("TotalAP")), xNullFunctions.decNull(ubalRecord("RemainingBalance"))) - ubalAmt
                                                         End If
                                                     End If
                                                 End If
@@ -1166,7 +1167,7 @@ Public Class ACHFileGeneration
                                                 ' affects only later plan rows of the same client.
                                                 ubalRecord("Used") = "X"
                                                 If xNullFunctions.decNull(r("Distribution")) < 1 AndAlso Not xNullFunctions.bNull(r("IsManual")) Then
-                                                    ubalRecord("RemainingBalance") = xNullFunctions.decNull(ubalRecord("Amount")) - xNullFunctions.decNull(ubalRecord("TotalAP")) - ubalAmt - xNullFunctions.decNull(ubalRecord("RemainingBalance"))
+                                                    ubalRecord("RemainingBalance") = If(IsDBNull(ubalRecord("RemainingBalance")), xNullFunctions.decNull(ubalRecord("Amount")) - xNullFunctions.decNull(ubalRecord("TotalAP")), xNullFunctions.decNull(ubalRecord("RemainingBalance"))) - ubalAmt
                                                 End If
                                             End If
                                         End If
@@ -1548,6 +1549,7 @@ Public Class ACHFileGeneration
         ' FileMode.Create overwrites any file already at fPath.
         Dim fFile As New System.IO.FileStream(fPath, IO.FileMode.Create)
         Dim fReader As New System.IO.StreamWriter(fFile)
+        Try
         Dim entryHash As Integer = 0
         Dim batchCount As Integer = 0
         Dim blockCount As Integer = 0
@@ -1625,9 +1627,10 @@ Public Class ACHFileGeneration
 
         fReader.Flush()
         fFile.Flush()
-
+        Finally
         fReader.Close()
         fFile.Close()
+        End Try
 
         fFile = Nothing
         fReader = Nothing
