@@ -113,9 +113,8 @@ Public Class ACHFileGenerationCAN
                         Dim iDefTAID As Integer = 0
 
                         strSQL = "EXEC GetDefaultTransAccountIDForClient " & xNullFunctions.iNull(curClientID, 1, True)
-                        ' A failed lookup shows a message, and the run continues with iDefTAID as
-                        ' the call left it.
-                        If Not dbCal.SelectScalarInteger(strSQL, iDefTAID, erMsg) Then MsgBox(erMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                        ' A failed lookup stops the build, with erMsg as the call set it.
+                        If Not dbCal.SelectScalarInteger(strSQL, iDefTAID, erMsg) Then Return False
 
                         ' This flag is set for any client with ACHCount above zero even when no
                         ' entry results, so the empty-file check below fires only when no client
@@ -434,11 +433,11 @@ Public Class ACHFileGenerationCAN
                                                         If xNullFunctions.decNull(UnPP.Item("Distribution"), ENUMS.xNULLRETURNTYPE.RETURNDEFAULT, True, Nothing) < 1 And Not xNullFunctions.bNull(UnPP.Item("IsManual"), ENUMS.xNULLRETURNTYPE.RETURNDEFAULT, True) Then
                                                             ' Stores what is left of the charge after this
                                                             ' share, so the filter above can pick it up again.
-                                                            ' With Amount 200, TotalAP 0, subAmt 100 and a
-                                                            ' stored remainder of 0, the result is 100. A second
-                                                            ' share of 100 then leaves 200 − 0 − 100 − 100 = 0,
+                                                            ' With Amount 200, TotalAP 0, subAmt 100 and no
+                                                            ' stored remainder, the result is 100. A second
+                                                            ' share of 100 then leaves 100 − 100 = 0,
                                                             ' and the charge drops out.
-                                                            drAR.Item("RemainingBalance") = xNullFunctions.decNull(drAR.Item("Amount"), ENUMS.xNULLRETURNTYPE.RETURNDEFAULT, True, Nothing) - xNullFunctions.decNull(drAR.Item("TotalAP"), ENUMS.xNULLRETURNTYPE.RETURNDEFAULT, True, Nothing) - subAmt - xNullFunctions.decNull(drAR.Item("RemainingBalance"), ENUMS.xNULLRETURNTYPE.RETURNDEFAULT, True, Nothing)
+                                                            drAR.Item("RemainingBalance") = If(IsDBNull(drAR.Item("RemainingBalance")), CDec(xNullFunctions.decNull(drAR.Item("Amount"), ENUMS.xNULLRETURNTYPE.RETURNDEFAULT, True, Nothing)) - CDec(xNullFunctions.decNull(drAR.Item("TotalAP"), ENUMS.xNULLRETURNTYPE.RETURNDEFAULT, True, Nothing)), CDec(drAR.Item("RemainingBalance"))) - subAmt
                                                         End If
                                                     End If
                                                 End If
@@ -882,6 +881,7 @@ Public Class ACHFileGenerationCAN
             'Open the text file for writing
             Dim fs As New System.IO.FileStream(fPath, System.IO.FileMode.Create)
             Dim sw1 As New System.IO.StreamWriter(fs)
+            Try
             Dim ret As Boolean
 
             Dim fileRecordCounter As Integer = 0
@@ -985,6 +985,11 @@ Public Class ACHFileGenerationCAN
             fs = Nothing
             sw1 = Nothing
             Return True
+            Catch
+                sw1.Close()
+                fs.Close()
+                Throw
+            End Try
 
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(meth, ex)
