@@ -10,17 +10,21 @@ Public Class ACHInverter
         LoggingService.MethodTimeLogger.Enter(Reflection.MethodInfo.GetCurrentMethod, "ACH.Generate ACH File", New Object() {filename, ermsg}, False)
         Dim timer As System.Diagnostics.Stopwatch = System.Diagnostics.Stopwatch.StartNew
         Try
+            Dim newFile As FileStream = Nothing
+            Dim sw As StreamWriter = Nothing
+            Dim aFile As FileStream = Nothing
+            Dim sr As StreamReader = Nothing
             Try
 
                 Dim FI As FileInfo = New FileInfo(filename)
                 Dim newpath As String = ""
                 ' For C:\ach\batch.txt the copy is C:\ach\REVERSED_batch.txt. FileMode.Create
                 ' overwrites an earlier reversed copy.
-                newpath = FI.DirectoryName & "\REVERSED_" & FI.Name.Replace(FI.Extension, "") & FI.Extension
-                Dim newFile As FileStream = New FileStream(newpath, FileMode.Create)
-                Dim sw As StreamWriter = New StreamWriter(newFile)
-                Dim aFile As FileStream = New FileStream(filename, FileMode.Open)
-                Dim sr As StreamReader = New StreamReader(aFile)
+                newpath = FI.DirectoryName & "\REVERSED_" & Path.GetFileNameWithoutExtension(FI.Name) & FI.Extension
+                newFile = New FileStream(newpath, FileMode.Create)
+                sw = New StreamWriter(newFile)
+                aFile = New FileStream(filename, FileMode.Open)
+                sr = New StreamReader(aFile)
                 Dim TransCode As String = "A"
                 Dim ACHline As String = ""
 
@@ -88,6 +92,11 @@ Public Class ACHInverter
                 ' message. The timing log in Finally still runs.
                 ermsg = ex.Message
                 Return False
+            Finally
+                CloseQuietly(sr)
+                CloseQuietly(aFile)
+                CloseQuietly(sw)
+                CloseQuietly(newFile)
             End Try
             Return True
         Catch ex As Exception
@@ -175,5 +184,13 @@ Public Class ACHInverter
         End Try
 
     End Function
+
+    Private Sub CloseQuietly(ByVal item As IDisposable)
+        If item Is Nothing Then Return
+        Try
+            item.Dispose()
+        Catch
+        End Try
+    End Sub
 
 End Class
