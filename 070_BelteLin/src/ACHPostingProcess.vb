@@ -259,13 +259,13 @@ Public Class ACHPostingProcess
             ' ap2(1) holds two elements, indexes 0 and 1.
             Dim ap2(1) As OleDb.OleDbParameter
             Dim appb As New OleDb.OleDbParameter
-            appb.DbType = DbType.Int16
+            appb.DbType = DbType.Int32
             appb.ParameterName = "@BatchID"
             appb.Value = ACHBatchID
             ap2(0) = appb
 
             appb = New OleDb.OleDbParameter
-            appb.DbType = DbType.Int16
+            appb.DbType = DbType.Int32
             appb.ParameterName = "@UserID"
             appb.Value = SharedObjects.Globals.gUsr.RefID
             ap2(1) = appb
