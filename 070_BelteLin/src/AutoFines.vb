@@ -104,6 +104,8 @@ Public Class AutoFines
                 If Not dsData.Tables("AFV") Is Nothing AndAlso dsData.Tables("AFV").Rows.Count > 0 Then
                     Return ProcessAutoFines(dsData.Tables("AFV"), eMsg, html)
                 End If
+            Else
+                Return False
             End If
         Catch ex As Exception
             ' Appends to any message already set by the data call. LoadCCSettings replaces it
@@ -145,6 +147,7 @@ Public Class AutoFines
 
         Dim iBatch As Integer
         Dim s As String = ""
+        Dim HadException As Boolean = False
         Try
             'get the next batch id
             If Not GetNextBatchID(Enums.BatchTypes.SystemAutoFine, "Auto Fines", Now(), "", localDT, iBatch, erMsg) Then
@@ -250,6 +253,7 @@ Public Class AutoFines
                         Return False
                     End If
                     Dim r As DataRow
+                    fiArt = Nothing
                     For Each r In dsCA.Tables("Client").Rows
                         erMsg &= "k"
                         fiArt = New ARTransactionClient(r)
@@ -261,7 +265,7 @@ Public Class AutoFines
 
                 erMsg &= "l"
 
-                If Not fiArt Is Nothing Then
+                If Not fiArt Is Nothing AndAlso DateIntAmt > 0 Then
                     ' Progress letters are reset for each violation that has client settings,
                     ' so the trail shows only the current violation's steps.
                     erMsg = ""
@@ -283,6 +287,7 @@ Public Class AutoFines
                             Dim item As New AutoFineResult
 
                             Dim IsTransPosted As Boolean = False
+                            Dim IsFineSaved As Boolean = False
                             Dim ccID As Integer = 0
                             ' A compliance cost center of -1 means the violation's group cost
                             ' center is used instead.
@@ -365,6 +370,7 @@ Public Class AutoFines
                                 fi.ViolationID = ViolationID
 
                                 If fi.Save(localDT, erMsg) Then
+                                    IsFineSaved = True
                                     Dim va As New ViolationAction
                                     With va
                                         .Action = "Assessed fine in the amount of:  " & FormatCurrency(FineAmount) & " (auto fine)."
@@ -401,6 +407,12 @@ Public Class AutoFines
                                 End If
                                 erMsg &= "D"
                             Catch ex As Exception
+                                item.Error = ex.Message
+                                HadException = True
+                                If IsFineSaved Then
+                                    s = "UPDATE Fines SET IsDeleted = 1 WHERE FineID = " & xNullFunctions.iNull(fi.FineID, 1, True)
+                                    localDT.Update(s, erMsg)
+                                End If
                                 If IsTransPosted Then
                                     arTrans.ReverseEntry(localDT, FineDates, False, "Auto Fine Failure", erMsg, False, False)
                                 End If
@@ -430,7 +442,7 @@ Public Class AutoFines
             Return False
         End Try
 
-        Return True
+        Return Not HadException
     End Function
     ''' <summary>
     ''' Builds the HTML report of successes and failures, stores it in Batch.ReportHTML and
@@ -569,7 +581,7 @@ Public Class AutoFines
             html = sb.ToString
 
             aSQL = "UPDATE Batch SET ReportHTML = " & xNullFunctions.sNull(html, 1, True) & " WHERE BatchID = " & xNullFunctions.iNull(BatchID, 1, True)
-            localDT.Update(aSQL, eMsg)
+            If Not localDT.Update(aSQL, eMsg) Then Return False
 
 
         Catch ex As Exception
