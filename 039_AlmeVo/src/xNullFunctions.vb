@@ -484,7 +484,7 @@ Public Module xNullFunctions
 
             If (value Is Nothing OrElse value.ToString = "") And AllowNull Then Return "NULL"
             Try
-                Return "'" & value.ToString & "'"
+                Return "'" & Replace(value.ToString, "'", "''") & "'"
             Catch x As Exception
                 ex = x
                 If AllowNull Then
