@@ -22,10 +22,11 @@ Partial Class frmSelectUnitAccount
 	'Do not modify it using the code editor.
 	<System.Diagnostics.DebuggerStepThrough()>
 	Private Sub InitializeComponent()
+		Me.components = New System.ComponentModel.Container()
 		Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmSelectUnitAccount))
-		Me.ImageList3 = New System.Windows.Forms.ImageList()
+		Me.ImageList3 = New System.Windows.Forms.ImageList(Me.components)
 		Me.btnSave = New ControlsLib.DJButton()
-		Me.ImageList1 = New System.Windows.Forms.ImageList()
+		Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
 		Me.btnCancel = New ControlsLib.DJButton()
 		Me.Label1 = New System.Windows.Forms.Label()
 		Me.clbUnitAccounts = New ControlsLib.TGCheckedListBox()
