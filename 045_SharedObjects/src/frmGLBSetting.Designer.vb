@@ -24,8 +24,9 @@ Partial Class frmGLBSetting
     'Do not modify it using the code editor.
     <Global.System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmGLBSetting))
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnSaveExit = New ControlsLib.DJButton()
         Me.btnCancel = New ControlsLib.DJButton()
         Me.cmbPostingCodes = New ControlsLib.BMComboBox()
