@@ -23,6 +23,17 @@ Public Class FunctionsTests
         Assert.Equal("secret text", Functions.DECRYPT64(enc))
         Assert.Equal("", Functions.DECRYPT64("not base64 !"))
     End Sub
+
+    <Fact>
+    Public Sub PadValueMoney_KeepsTheCentsUnderACommaCulture()
+        Dim was = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Assert.Equal("0000123450", Functions.PadValueMoney(1234.5D, 10))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = was
+        End Try
+    End Sub
 End Class
 
 Public Class HolidaysTests
@@ -100,5 +111,39 @@ Public Class ClientClosingSettingsTests
         Assert.Equal(expected, s.AllowPostingToThisPeriod(3, ct, Date.Parse(post)))
         Assert.True(s.AllowPostingToThisPeriod(4, ct, #1/1/1990#))
         Assert.Equal(#1/1/2000#, s.GetLastClosingDate(4, ct))
+    End Sub
+End Class
+
+Public Class UsrTests
+    <Fact>
+    Public Sub SignInCopy_KeepsTheCostCenterLimits()
+        Dim u As New Usr(5, AlmeVo.Enums.UserTypes.Employee, "pat", "pw") With {.AllCostCenters = False, .AssignedCostCenters = New List(Of Integer) From {3, 7}}
+        Dim ser As New USRSerialization, msg As String = "", bin() As Byte = Nothing, back As Usr = Nothing
+        Assert.True(ser.Serialize(u, msg, bin))
+        Assert.True(ser.DeSerialize(back, msg, bin), msg)
+        Assert.False(back.AllCostCenters)
+        Assert.Equal({3, 7}, back.AssignedCostCenters)
+    End Sub
+End Class
+
+Public Class BillingRecordTests
+    <Fact>
+    Public Sub BillingRowWithoutAmount_BuildsARecordOfZero()
+        Dim br As New DataTable, cd As New DataTable
+        For Each c In {"ClientID", "BillingRecordID", "Frequency", "Amount", "Description", "StartDate", "EndDate", "PostingDay", "TAcctID", "CalcType", "StatementLateDays"} : br.Columns.Add(c, GetType(Object)) : Next
+        For Each c In {"StatementLateFee", "StatementLateFeeType", "StatementLateFeePercentage", "ClientCouponCode", "ClientVendorCode", "ClientCouponTypeID", "ClientCouponMailCode", "StatementDay", "BACClientCode", "BACClientSuffix", "BACIncludeTransAccount"} : cd.Columns.Add(c, GetType(Object)) : Next
+        Dim r = New ClientBillingRecord(br.Rows.Add(1, 2, 1, DBNull.Value, "Assessment"), cd.Rows.Add(), 1)
+        Assert.Equal(0D, r.Amount)
+    End Sub
+End Class
+
+Public Class DateAndReasonDialogTests
+    <Fact>
+    Public Sub Dialog_OpensOnTheDateTheCallerSets()
+        Using f As New frmSelDateAndReason
+            f.SelectedDate = #3/5/2024#
+            f.Show()
+            Assert.Equal(#3/5/2024#, f.SelectedDate)
+        End Using
     End Sub
 End Class
