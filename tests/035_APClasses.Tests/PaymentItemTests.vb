@@ -9,11 +9,11 @@ Public Class PaymentItemTests
     End Sub
 
     ' The payment amount nets the invoice balances in list order: a credit that would take the total
-    ' below zero is cut to cancel it, and the netting stops once the total is zero. Sorting first
-    ' puts a client's credits after its charges.
+    ' below zero is cut to cancel it, and the invoices after it still count. Sorting first puts a
+    ' client's credits after its charges.
     <Theory>
     <InlineData(False, "100,40,-200", 0, "100,40,-140")>
-    <InlineData(False, "-50,80", 0, "0,80")>
+    <InlineData(False, "-50,80", 80, "0,80")>
     <InlineData(True, "-50,80", 30, "80,-50")>
     Public Sub Amount_NetsCreditsAgainstTheChargesBeforeThem(sort As Boolean, balances As String, expected As Decimal, after As String)
         Dim item As New APClasses.PaymentItem("", "", ConnectionTypes.DirectOnly, 1)
