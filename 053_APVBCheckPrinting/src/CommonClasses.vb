@@ -130,7 +130,7 @@ Public Class PaymentItem
     ''' sums remaining balances in list order, and each credit offsets only what has built up
     ''' before it. A credit that would push the running total below zero is cut to cancel it
     ''' exactly, and that record's RemainingBalance and InvoiceAmount are overwritten. Example:
-    ''' 100 then -150 gives the credit -100 and a result of 0.
+    ''' 100 then -150 gives the credit -100 and a result of 0. Later invoices still count.
     ''' </summary>
     Default Public ReadOnly Property Amount(ByVal bSort As Boolean) As Decimal
         Get
@@ -154,9 +154,6 @@ Public Class PaymentItem
                 Else
                     amt = amt + inv.RemainingBalance
                 End If
-                ' The walk stops as soon as the total reaches zero, so invoices after that
-                ' point are neither counted nor adjusted.
-                If amt = 0 Then Exit For
             Next
 
             Return amt
@@ -170,11 +167,11 @@ Public Class PaymentItem
 
 
     ''' <summary>
-    ''' An empty list is replaced by a new one, so an empty ArrayList given through Invoices is
-    ''' not the one appended to.
+    ''' A new list is made only when Invoices was set to Nothing, so a list given through
+    ''' Invoices is the one appended to.
     ''' </summary>
     Public Sub AddToInvoiceArray(ByVal inv As Common_Objects.InvoiceViewerRecord)
-        If mInvoices.Count = 0 Then
+        If mInvoices Is Nothing Then
             mInvoices = New ArrayList
         End If
         mInvoices.Add(inv)
