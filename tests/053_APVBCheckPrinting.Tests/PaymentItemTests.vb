@@ -18,7 +18,7 @@ Public Class PaymentItemTests
 
     <Theory>
     <InlineData(True, 110)>   ' sorted: 80 and 50 come before the credit of -20
-    <InlineData(False, 0)>    ' unsorted: the leading credit meets a total of 0 and the walk stops
+    <InlineData(False, 130)>  ' unsorted: the leading credit meets a total of 0 and is cut to 0
     Public Sub Amount_NetsCreditsAgainstEarlierBalances(sort As Boolean, expected As Decimal)
         Dim p = Item("C", -20, "A", 80, "B", 50)
         Assert.Equal(expected, p.Amount(sort))
