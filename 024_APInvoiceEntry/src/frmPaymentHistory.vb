@@ -174,6 +174,7 @@ Public Class frmPaymentHistory
                     frm.LoadPayment(PaymentObj.PaymentID)
                     If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
                     End If
+                    frm.Dispose()
                 Else
                     With New AP.frmViewPayment(Globals.DT)
                         ' The save flag is cleared on every view. It ends up holding only the
@@ -185,9 +186,10 @@ Public Class frmPaymentHistory
                         If .ShowDialog = Windows.Forms.DialogResult.OK Then
                             bNeedToSaveInvoice = .NeedToSaveInvoice
                             ' A void changes the invoice's lines, so the caller is told to reload
-                            ' them.
-                            bNeedToReloadLineItems = .PaymentVoided
+                            ' them; once set, a later view leaves it set.
+                            bNeedToReloadLineItems = bNeedToReloadLineItems Or .PaymentVoided
                         End If
+                        .Dispose()
                     End With
                 End If
                 ' Rebuilds the grid from the database so a void or other change made in the dialog
