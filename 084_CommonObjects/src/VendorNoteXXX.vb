@@ -183,6 +183,7 @@ Public Class VendorNoteXXX
 			' Deleted documents are removed after the loop, so the collection is not changed
 			' while it is being enumerated.
 			Dim lDeletedDocs As ArrayList = New ArrayList()
+			Dim bDocsOK As Boolean = True
 			For Each d As DocumentXXX In Documents
 				'Save the New and Dirty Documents
 				Select Case d.State
@@ -191,11 +192,10 @@ Public Class VendorNoteXXX
 					Case AlmeVo.Enums.ObjectStates.Modified, AlmeVo.Enums.ObjectStates.New
 						d.ItemID = NoteID
 						d.ItemType = AlmeVo.Enums.ObjectTypes.vendornote
-						d.Save(eMsg)
+						If Not d.Save(eMsg) Then bDocsOK = False
 						State = AlmeVo.Enums.ObjectStates.NoChange
 					Case AlmeVo.Enums.ObjectStates.Deleted
-						d.Delete(eMsg)
-						lDeletedDocs.Add(d)
+						If d.Delete(eMsg) Then lDeletedDocs.Add(d) Else bDocsOK = False
 
 					Case Else
 				End Select
@@ -206,6 +206,7 @@ Public Class VendorNoteXXX
 			For Each dRow As DocumentXXX In lDeletedDocs
 				Documents.Remove(dRow)
 			Next
+			If Not bDocsOK Then Return False
 			' Runs on every successful save. CreateAlert only raises an alert when users or
 			' roles are queued, then empties both lists, so a later save does not alert the
 			' same recipients again.
@@ -258,7 +259,7 @@ Public Class VendorNoteXXX
 
 		' All three values are integers written straight into the command text.
 		sSQL = "EXEC DeleteObject " & AlmeVo.iNull(AlmeVo.Enums.ObjectTypes.vendornote) & ", " & AlmeVo.iNull(NoteID) & ", " & AlmeVo.iNull(mUserID)
-		lDT.ExecuteSQL(sSQL, eMsg, Nothing)
+		If Not lDT.ExecuteSQL(sSQL, eMsg, Nothing) Then Return False
 		State = AlmeVo.Enums.ObjectStates.Deleted
 		Return True
 	End Function
