@@ -156,6 +156,7 @@ namespace CommonClasses
 
 				//Save Attachments
 				List<Document> removeList = new List<Document>();
+				bool docsOK = true;
 				foreach( Document document in Documents )
 				{
 					// Attachments are saved after the note so that a newly created NoteID is known
@@ -164,15 +165,17 @@ namespace CommonClasses
 					{
 						document.ItemID = NoteID;
 						document.ItemType = Enums.ObjectTypes.VendorNote;
-						document.Save( cp, ref eMsg );
-						// This sets the note's own State, not the document's, and a failed
-						// document save is not checked before moving on.
+						if( !document.Save( cp, ref eMsg ) )
+							docsOK = false;
+						// This sets the note's own State, not the document's.
 						State = Enums.ObjectStates.NoChange;
 					}
 					else if( document.State == Enums.ObjectStates.Deleted )
 					{
-						document.Delete( cp, ref eMsg );
-						removeList.Add( document );
+						if( document.Delete( cp, ref eMsg ) )
+							removeList.Add( document );
+						else
+							docsOK = false;
 					}
 				}
 				// Deleted documents are collected first and removed afterwards because removing
@@ -181,6 +184,8 @@ namespace CommonClasses
 				{
 					Documents.Remove( document );
 				}
+				if( !docsOK )
+					return false;
 
 				//Create Alerts
 				if( !CreateAlert( _clientid, ref eMsg ) )
