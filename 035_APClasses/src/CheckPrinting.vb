@@ -66,6 +66,7 @@ Public Class CheckPrinting
     Private CheckMemo As String = ""
     Private pfc As New Drawing.Text.PrivateFontCollection()
     Private micrFont As Drawing.Font
+    Private mFontMemory As New ArrayList
     Private mUseOfficialAddress As Boolean = False
     Private mUseAbbreviatedStub As Boolean = False
 
@@ -144,7 +145,8 @@ Public Class CheckPrinting
                 Catch ex As TypeLoadException
                 End Try
 
-                Marshal.FreeHGlobal(pbFont)
+                ' The collection reads this memory while it is in use, so it is freed in Dispose.
+                mFontMemory.Add(pbFont)
             Next
 
             Return pvtFont
@@ -1598,12 +1600,11 @@ Public Class CheckPrinting
         Dim sw = Stopwatch.StartNew()
 
         Try
-            Dim r As String = ConvertCurrencyToEnglish(amt)
+            Dim r As String = ConvertCurrencyToEnglish(Math.Round(amt, 2, MidpointRounding.AwayFromZero))
             Dim c As String = ""
-            ' The cents come from the decimal's text and are padded to two digits, so 1234.5 gives
-            ' 50/100. With no fraction part the line reads 00/100. CStr follows the current
-            ' culture, while Str in ConvertCurrencyToEnglish always uses a period.
-            Dim cTest() As String = CStr(amt).Split(".")
+            ' The cents come from the amount rounded to two places and written with a period, so
+            ' 1234.5 gives 50/100 and a whole amount 00/100.
+            Dim cTest() As String = Math.Round(amt, 2, MidpointRounding.AwayFromZero).ToString("0.00", Globalization.CultureInfo.InvariantCulture).Split(".")
             Dim bTmp As String = ""
             Dim sTmp As String = "DOLLARS"
             Dim sTmpLC As String = "Dollars"
@@ -2083,7 +2084,8 @@ Public Class CheckPrinting
                     Dim k As Decimal = 1
                     Dim dt As Bitmap
                     Dim p As IntPtr
-                    s.Write(b, 0, b.Length - 1)
+                    s.Write(b, 0, b.Length)
+                    s.Position = 0
                     Dim f As New Bitmap(s)
 
                     k = f.Height / f.Width
@@ -2380,8 +2382,8 @@ Public Class CheckPrinting
         End Try
     End Sub
     ''' <summary>
-    ''' Only lDT is released and any error from it is ignored. disposedValue is set either way, so
-    ''' later calls do nothing.
+    ''' lDT, the MICR font and its font memory are released; any error from lDT is ignored.
+    ''' disposedValue is set either way, so later calls do nothing.
     ''' </summary>
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
         MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "AP.Payments.CheckPrinting", New Object() {disposing}, False)
@@ -2395,6 +2397,12 @@ Public Class CheckPrinting
                     Catch ex As Exception
 
                     End Try
+                    If micrFont IsNot Nothing Then micrFont.Dispose()
+                    If pfc IsNot Nothing Then pfc.Dispose()
+                    For Each pb As IntPtr In mFontMemory
+                        Marshal.FreeHGlobal(pb)
+                    Next
+                    mFontMemory.Clear()
                 End If
             End If
             disposedValue = True
