@@ -206,8 +206,8 @@ Public Class PayablesVendorJobTests
         Assert.Equal("2|Assigned", a.ItemID & "|" & a.AssignState.ToString())
     End Sub
 
-    ' 1099s: an adjustment of a vendor's 1099 amount at an association, saved and listed back with the vendor;
-    ' a deleted one drops out.
+    ' 1099s: an adjustment of a vendor's 1099 amount at an association, saved and listed back with the vendor,
+    ' changed and saved again; a deleted one drops out.
     <Fact>
     Public Sub A1099Adjustment_IsListedWithTheVendor_UntilDeleted()
         Dim d As CaliberData.Data = mDB.Data
@@ -225,6 +225,12 @@ Public Class PayablesVendorJobTests
         Dim v As New Vendor(ds.Tables("V").Rows(0), d.ConnectionString, d.URL, d.ConnectionType, 1)
         Dim back As Vendor1099 = v.Vendor1099s.Single()
         Assert.Equal("Harbor View Rentals|125|Paid outside AP", back.ClientName & "|" & back.Amount.ToString("0.##") & "|" & back.Description)
+
+        ' Changed as loaded, it stays the vendor's.
+        back.Amount = 150D
+        Assert.True(back.Save(er), er)
+        v.LoadVendor1099s(er)
+        Assert.Equal(150D, v.Vendor1099s.Single().Amount)
 
         back.IsDeleted = True
         Assert.True(back.Save(er), er)
