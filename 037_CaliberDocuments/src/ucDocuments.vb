@@ -677,10 +677,11 @@ Public Class ucDocuments
                         Next
                         Dim buffer As Byte()
                         If File.Exists(source) Then
-                            ' This opens with FileStream's default read/write access. If the
-                            ' source cannot be opened that way, the exception ends the whole batch
-                            ' in the Catch, and files already added stay in the grid.
-                            Dim docRead As New FileStream(source, FileMode.Open)
+                            ' This opens for reading only, so a read-only file or one another
+                            ' program holds open can be added. If the source cannot be opened, the
+                            ' exception ends the whole batch in the Catch, and files already added
+                            ' stay in the grid.
+                            Dim docRead As New FileStream(source, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
                             ' An upper bound of Length - 1 gives exactly Length bytes; a
                             ' zero-length file yields an empty buffer and an empty temp file.
                             ReDim buffer(docRead.Length - 1)
@@ -1027,7 +1028,7 @@ Public Class ucDocuments
                         Next
                         Dim buffer As Byte()
                         If File.Exists(source) Then
-                            Dim docRead As New FileStream(source, FileMode.Open)
+                            Dim docRead As New FileStream(source, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
                             ReDim buffer(docRead.Length - 1)
                             docRead.Read(buffer, 0, buffer.Length)
                             ms = New MemoryStream
