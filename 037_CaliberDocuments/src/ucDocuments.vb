@@ -711,9 +711,8 @@ Public Class ucDocuments
                     doc.DocTitle = filename
                     doc.DocPath = tempName
                     ' The extension is the text after the last dot, so "report.pdf" gives "pdf".
-                    ' With no dot, LastIndexOf is -1 and the whole name becomes the extension:
-                    ' "README" gives "README".
-                    doc.Extension = filename.Substring(filename.LastIndexOf(".") + 1)
+                    ' With no dot it is empty: "README" gives "".
+                    doc.Extension = Path.GetExtension(filename).TrimStart("."c)
                     doc.State = ObjectStates.Add
                     SetDocProperties(doc)
                     lv.Tag = doc
@@ -757,7 +756,7 @@ Public Class ucDocuments
                     ' DocPath here is the user's original file, whereas drops and pastes point
                     ' DocPath at a copy in the temp folder.
                     doc.DocPath = filename
-                    doc.Extension = filename.Substring(filename.LastIndexOf(".") + 1)
+                    doc.Extension = Path.GetExtension(filename).TrimStart("."c)
                     doc.State = ObjectStates.Add
                     SetDocProperties(doc)
                     lv.Tag = doc
@@ -1053,7 +1052,7 @@ Public Class ucDocuments
 
                     doc.DocTitle = filename
                     doc.DocPath = tempName
-                    doc.Extension = filename.Substring(filename.LastIndexOf(".") + 1)
+                    doc.Extension = Path.GetExtension(filename).TrimStart("."c)
                     doc.State = ObjectStates.Add
                     SetDocProperties(doc)
                     lv.Tag = doc
