@@ -632,7 +632,7 @@ Public Class ucDXDocuments
                     d.AddedBy = _User.FirstName & " " & _User.LastName
                     d.DocTitle = fname
                     d.DocPath = tmppath
-                    d.Extension = fname.Substring(fname.LastIndexOf(".") + 1)
+                    d.Extension = System.IO.Path.GetExtension(fname).TrimStart("."c)
                     d.State = Enums.ObjectStates.Added
                     d.ItemID = _ItemID
                     d.ItemType = _ItemType
@@ -788,7 +788,7 @@ Public Class ucDXDocuments
                     d.DocTitle = fname
                     d.DocPath = tmppath
                     d.Bin = tmpfs.ToArray()
-                    d.Extension = fname.Substring(fname.LastIndexOf(".") + 1)
+                    d.Extension = System.IO.Path.GetExtension(fname).TrimStart("."c)
                     d.State = Enums.ObjectStates.Added
                     d.ItemID = _ItemID
                     d.ItemType = _ItemType
