@@ -846,6 +846,7 @@ Public Class ucDocuments
                                 docNameWithExtension = destPath
                             Catch ex As IOException
                                 'Try writing our extension onto the end of the file.
+                                If Not destPath.EndsWith("_tmp." & mDoc.Extension) Then destPath = destPath.Insert(destPath.LastIndexOf("."), "_tmp")
                                 destPath = destPath.Replace("_tmp." & mDoc.Extension, "(" & extension.ToString & ")_tmp." & mDoc.Extension)
                                 extension = extension + 1
                             End Try
@@ -1184,6 +1185,7 @@ Public Class ucDocuments
                                 docNameWithExtension = destPath
                             Catch ex As IOException
                                 'Try writing our extension onto the end of the file.
+                                If Not destPath.EndsWith("_tmp." & mDoc.Extension) Then destPath = destPath.Insert(destPath.LastIndexOf("."), "_tmp")
                                 destPath = destPath.Replace("_tmp." & mDoc.Extension, "(" & extension.ToString & ")_tmp." & mDoc.Extension)
                                 extension = extension + 1
                             End Try
