@@ -350,12 +350,11 @@ Public Class BellanexBudgetComparison
                 'Do the process again for the budget amounts which are contained within the cost center object.
                 drs = mDSBalances.Tables("Budgeted" & mARDateRanges.IndexOf(dRng).ToString).Select("ParentID = 0  OR ParentID IS NULL", "CategoryName, AccountNumber")
                 For Each dr In drs
-                    ' The parent contributes its BudgetedAmount, while its direct children
-                    ' contribute their Balance column.
+                    ' The parent and its direct children contribute their BudgetedAmount.
                     balanceTotal = xNullFunctions.decNull(dr("BudgetedAmount"))
                     yDrs = mDSBalances.Tables("Budgeted" & mARDateRanges.IndexOf(dRng).ToString).Select("ParentID = " & xNullFunctions.iNull(dr("AccountID")))
                     For Each cdr In yDrs
-                        balanceTotal += xNullFunctions.decNull(cdr("Balance"))
+                        balanceTotal += xNullFunctions.decNull(cdr("BudgetedAmount"))
                     Next
                     ' Budget summaries take every top-level row, without the transaction and
                     ' zero-balance filter used in the actual pass.
