@@ -311,7 +311,7 @@ Namespace Caliber.CustomReports.PELRAVEL
                         For Each dr As DataRow In mDSBalances.Tables("Budgeted" & mARDateRanges.IndexOf(iDateRanges).ToString).Select("ParentID = 0  OR ParentID IS NULL", "CategoryName, AccountNumber")
                             Dim budgetBalance As Decimal = decNull(dr("BudgetedAmount"))
                             For Each drL2 As DataRow In mDSBalances.Tables("Budgeted" & mARDateRanges.IndexOf(iDateRanges).ToString).Select("ParentID = " & iNull(dr("AccountID")))
-                                budgetBalance += decNull(drL2("Balance"))
+                                budgetBalance += decNull(drL2("BudgetedAmount"))
                             Next
                             ' The budget summaries count every top-level budget row of an expense
                             ' or income type. There is no transaction-count test and no
