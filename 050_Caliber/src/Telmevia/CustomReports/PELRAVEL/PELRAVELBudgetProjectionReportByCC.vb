@@ -381,7 +381,7 @@ Public Class PELRAVELBudgetProjectionReportByCC
 
 
                 ' now lets handle the YTD for the Year
-                For Each row As DataRow In mDSBalances.Tables("ytdBalances").Select("Used IS NULL AND CostCenterID = " & iNull(ccObject.CostCenterID, 1), "CategoryName, AccountNumber")
+                For Each row As DataRow In mDSBalances.Tables("ytdBalances").Select("(ParentID = 0 OR ParentID IS NULL) AND Used IS NULL AND CostCenterID = " & iNull(ccObject.CostCenterID, 1), "CategoryName, AccountNumber")
                     Dim dBalance As Decimal = decNull(row("Balance"))
                     Dim iTransactionCount As Integer = iNull(row("TransactionCount"))
                     ' Like the child select in the monthly pass, this one is filtered by
