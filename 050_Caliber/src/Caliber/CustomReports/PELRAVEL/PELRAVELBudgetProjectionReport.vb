@@ -363,7 +363,7 @@ Namespace Caliber.CustomReports.PELRAVEL
 
                 Next
                 'Go through YTD accounts not used
-                For Each drYTD As DataRow In mDSBalances.Tables("ytdBalances").Select("Used IS NULL", "CategoryName, AccountNumber")
+                For Each drYTD As DataRow In mDSBalances.Tables("ytdBalances").Select("(ParentID = 0 OR ParentID IS NULL) AND Used IS NULL", "CategoryName, AccountNumber")
                     Dim accountBalance As Decimal = decNull(drYTD("Balance"))
                     Dim transactionCount As Integer = iNull(drYTD("TransactionCount"))
                     For Each yudChildDR As DataRow In mDSBalances.Tables("ytdBalances").Select("ParentID = " & iNull(drYTD("AccountID")))
