@@ -413,7 +413,7 @@ Public Class BellanexBudgetComparison
 
             ' Leftover YTD rows are accounts with YTD activity that no monthly top-level row
             ' claimed. They are listed with YTDTotal only.
-            ytdDrs = mDSBalances.Tables("ytdBalances").Select("Used IS NULL", "CategoryName, AccountNumber")
+            ytdDrs = mDSBalances.Tables("ytdBalances").Select("(ParentID = 0 OR ParentID IS NULL) AND Used IS NULL", "CategoryName, AccountNumber")
             For Each ytdDr In ytdDrs
                 balanceTotal = xNullFunctions.decNull(ytdDr("Balance"))
                 transCount = xNullFunctions.iNull(ytdDr("TransactionCount"))
