@@ -45,8 +45,8 @@ Public Class CustomReport
     Sub New(ByVal cp As CaliberData.ConnectionParameters, ByVal iClientID As Integer, ByVal sClientName As String, ByVal sReportName As String, ByVal dReportDate As DateTime, ByVal dEndDate As DateTime, ByVal bShowAccountNumber As Boolean, ByVal bZeroBalances As Boolean, ByVal sNetIncomeLabel As String, ByVal RetainedEarningsGLAccount As Integer, ByVal FYSTartMonth As Integer, ByVal dsInput As DataSet, ByVal ReportID As Integer)
         ' This base overload also takes the fixed report type and the client id.
         MyBase.New(cp, ReportID, AlmeVo.Enums.ReportTypes.KeysResidentStaffRequests, iClientID)
-        ' Any other ReportID leaves mRB as Nothing. ReportName then returns an empty string, but
-        ' RunReport and RunHTMLReport will throw.
+        ' Any other ReportID leaves mRB as Nothing. ReportName then returns an empty string, and
+        ' RunReport and RunHTMLReport return False.
         If ReportID = AlmeVo.Enums.ReportTypes.KeysResidentStaffRequests Then
             mRB = New KeysResidentStaffRequests(cp, iClientID, sClientName, sReportName, dReportDate, dEndDate, bShowAccountNumber, bZeroBalances, sNetIncomeLabel, RetainedEarningsGLAccount, FYSTartMonth, dsInput)
             Me.Landscape = True
@@ -74,6 +74,7 @@ Public Class CustomReport
         Dim bRetVal As Boolean
         ' Run the inner report first, then copy its HTML, so this object's ReportHTML holds the
         ' finished output.
+        If mRB Is Nothing Then Return False
         bRetVal = mRB.RunReport(erMsg)
         Me.ReportHTML = mRB.ReportHTML
         Return bRetVal
@@ -82,8 +83,10 @@ Public Class CustomReport
     'Revision History
     '5/2/13
     Public Overrides Function RunHTMLReport(ByRef erMsg As String) As Boolean
-        ' The output stays in mRB.ReportHTML and is not copied onto this object.
-        Return mRB.RunHTMLReport(erMsg)
+        ' The output is copied from mRB.ReportHTML onto this object.
+        If mRB Is Nothing Then Return False
+        RunHTMLReport = mRB.RunHTMLReport(erMsg)
+        Me.ReportHTML = mRB.ReportHTML
     End Function
 
 End Class
