@@ -99,9 +99,10 @@ Namespace Caliber.CustomReports.PELRAVEL
 
         End Sub
         ''' <summary>
-        ''' Needs mRB set by a constructor; it is called without a check.
+        ''' Returns False when no constructor branch set mRB.
         ''' </summary>
         Public Overrides Function RunReport(ByRef erMsg As String) As Boolean
+            If mRB Is Nothing Then Return False
             Dim b As Boolean = mRB.RunReport(erMsg)
             ' The HTML is built on the wrapped report. It is copied up for callers that read this
             ' object's ReportHTML.
@@ -109,9 +110,10 @@ Namespace Caliber.CustomReports.PELRAVEL
             Return b
         End Function
         Public Overrides Function RunHTMLReport(ByRef erMsg As String) As Boolean
-            ' Only RunReport copies ReportHTML, so after this call MyBase.ReportHTML keeps its
-            ' previous value.
-            Return mRB.RunHTMLReport(erMsg)
+            ' The output is copied from mRB.ReportHTML onto this object.
+            If mRB Is Nothing Then Return False
+            RunHTMLReport = mRB.RunHTMLReport(erMsg)
+            MyBase.ReportHTML = mRB.ReportHTML
         End Function
         Public Overrides ReadOnly Property ReportName As String
             Get
