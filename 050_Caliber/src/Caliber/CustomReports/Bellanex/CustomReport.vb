@@ -60,6 +60,7 @@ Namespace Caliber.CustomReports.Bellanex
     Public Overrides Function RunHTMLReport(ByRef erMsg As String) As Boolean
         If mRB Is Nothing Then Return False
         RunHTMLReport = mRB.RunHTMLReport(erMsg)
+        MyBase.ReportHTML = mRB.ReportHTML
     End Function
 
 End Class
