@@ -71,7 +71,7 @@ Public Class CustomReport
             End If
         Next
         ' mRB is built only for this report type. For any other ReportID it stays Nothing, and
-        ' RunReport or RunHTMLReport will throw.
+        ' RunReport or RunHTMLReport returns False.
         If ReportID = AlmeVo.Enums.ReportTypes.IxrivoCustomBalanceSheet Then
             mRB = New IxrivoCustomBalanceSheet(cp, iClientID, sClientName, ReportName, dEndDate, True, OperatingGLAccountId, ReserveGLAccountId, FYSTartMonth, dsInput, AlmeVo.Enums.ReportTypes.IxrivoCustomBalanceSheet)
         End If
@@ -90,6 +90,7 @@ Public Class CustomReport
         Dim bRetVal As Boolean
         ' Run the inner report first, then copy its HTML, so this object's ReportHTML holds the
         ' finished output.
+        If mRB Is Nothing Then Return False
         bRetVal = mRB.RunReport(erMsg)
         Me.ReportHTML = mRB.ReportHTML
         Return bRetVal
@@ -101,6 +102,7 @@ Public Class CustomReport
     Public Overrides Function RunHTMLReport(ByRef erMsg As String) As Boolean
         ' The output is copied from mRB.ReportHTML onto this object.
         Dim bRetVal As Boolean
+        If mRB Is Nothing Then Return False
         bRetVal = mRB.RunHTMLReport(erMsg)
         Me.ReportHTML = mRB.ReportHTML
         Return bRetVal
