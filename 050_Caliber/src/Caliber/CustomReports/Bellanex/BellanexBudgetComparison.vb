@@ -457,8 +457,8 @@ Public Class BellanexBudgetComparison
 
     ''' <summary>
     ''' Builds an account holding one period entry, with the same figure in the account Total and
-    ''' the period Total. Returns Nothing if reading any field fails, for example on a missing
-    ''' column.
+    ''' the period Total. A failure to read any field, for example on a missing column, is passed
+    ''' on to the caller.
     ''' </summary>
     Private Function CreateCCChildAccount(ByVal dr As DataRow, ByVal TotBalance As Decimal, ByVal YTDTotBalance As Decimal, ByVal BudgetAmount As Decimal, ByVal bShowAccountNumber As Boolean, ByVal PeriodIndex As Decimal) As ObjectAccount
         Dim ca As ObjectAccount
@@ -478,7 +478,7 @@ Public Class BellanexBudgetComparison
             ca.PeriodAmounts.Add(po)
             Return ca
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
     End Function
@@ -498,7 +498,7 @@ Public Class BellanexBudgetComparison
             ca.YTDTotal = totBalance
             Return ca
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
     End Function
