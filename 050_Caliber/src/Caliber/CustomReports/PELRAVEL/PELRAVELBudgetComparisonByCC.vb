@@ -449,7 +449,7 @@ Public Class PELRAVELBudgetComparisonByCC
             child.PeriodAmounts.Add(curBalance)
             Return child
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
@@ -467,7 +467,7 @@ Public Class PELRAVELBudgetComparisonByCC
             child.YTDTotal = totBalance
             Return child
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
