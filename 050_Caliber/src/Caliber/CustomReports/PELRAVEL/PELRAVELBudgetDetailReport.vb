@@ -309,7 +309,7 @@ Public Class PELRAVELBudgetDetailReport
             Return ChildAcct
 
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
     End Function
@@ -330,7 +330,7 @@ Public Class PELRAVELBudgetDetailReport
             Return ChildAcct
 
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
     End Function
