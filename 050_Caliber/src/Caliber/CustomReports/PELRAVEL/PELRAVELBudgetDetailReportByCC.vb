@@ -289,8 +289,8 @@ Public Class PELRAVELBudgetDetailReportByCC
 
     End Function
     ''' <summary>
-    ''' Builds an account carrying one period amount. It returns Nothing if reading any field from
-    ''' the row fails.
+    ''' Builds an account carrying one period amount. A failure to read any field from the row is
+    ''' passed on to the caller.
     ''' </summary>
     Private Function CreateCCChildAccount(ByVal dr As DataRow, ByVal TotBalance As Decimal, ByVal YTDTotBalance As Decimal,
                                           ByVal BudgetAmount As Decimal, ByVal bShowAccountNumber As Boolean, ByVal PeriodIndex As Decimal) As PELRAVELAccount
@@ -312,12 +312,12 @@ Public Class PELRAVELBudgetDetailReportByCC
 
             Return pelravelChildAccount
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
     ''' <summary>
-    ''' Builds an account carrying only a year-to-date total and no period amounts. It returns
-    ''' Nothing if reading any field from the row fails.
+    ''' Builds an account carrying only a year-to-date total and no period amounts. A failure to
+    ''' read any field from the row is passed on to the caller.
     ''' </summary>
     Private Function CreateYTDCCChildAccount(ByVal dr As DataRow, ByVal totBalance As Decimal, ByVal bShowAccountNumber As Boolean) As PELRAVELAccount
         Try
@@ -329,7 +329,7 @@ Public Class PELRAVELBudgetDetailReportByCC
             pelravelChildAccount.YTDTotal = totBalance
             Return pelravelChildAccount
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
     Public Overrides Function RunHTMLReport(ByRef erMsg As String) As Boolean
