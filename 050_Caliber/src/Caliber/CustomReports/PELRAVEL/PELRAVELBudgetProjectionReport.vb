@@ -417,7 +417,7 @@ Namespace Caliber.CustomReports.PELRAVEL
                 mAccount.PeriodAmounts.Add(mPeriodAmount)
                 Return mAccount
             Catch ex As Exception
-                Return Nothing
+                Throw
             End Try
         End Function
         'Creates a PELRAVELAccount from a datarow
@@ -432,7 +432,7 @@ Namespace Caliber.CustomReports.PELRAVEL
                 mAccount.YTDTotal = totBalance 'Not needed.
                 Return mAccount
             Catch ex As Exception
-                Return Nothing
+                Throw
             End Try
         End Function
         ''' <summary>
