@@ -434,7 +434,7 @@ Public Class PELRAVELBudgetProjectionReportByCC
     End Function
 
     ''' <summary>
-    ''' On any exception this returns Nothing, and the callers add that to ChildAccounts as is.
+    ''' Any exception is passed on to the caller.
     ''' </summary>
     Private Function CreateCCChildAccount(ByVal dr As DataRow, ByVal TotBalance As Decimal, YTDTotBalance As Decimal, ByVal BudgetAmount As Decimal, bShowAccountNumber As Boolean, ByVal PeriodIndex As Decimal) As PELRAVELAccount
 
@@ -458,7 +458,7 @@ Public Class PELRAVELBudgetProjectionReportByCC
 
             Return ChildAcct
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
 
@@ -480,7 +480,7 @@ Public Class PELRAVELBudgetProjectionReportByCC
 
             Return ChildAcct
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
 
