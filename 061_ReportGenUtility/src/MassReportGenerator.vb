@@ -69,7 +69,7 @@ Partial Public Class MassReportGenerator
 
 			If key Is Nothing Then
 				' if the user's key is not found in the registry, then try the local machine's key.
-				key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Microsoft\Internet Explorer\PageSetup", True)
+				key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Microsoft\Internet Explorer\PageSetup", False)
 			End If
 
 			footer = key.GetValue("footer")
