@@ -58,7 +58,7 @@ Public Class frmViewer
                 ' page setup is read first, then the machine-wide one.
                 Dim key As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Internet Explorer\PageSetup", True)
                 If key Is Nothing Then
-                    key = Registry.LocalMachine.OpenSubKey("Software\Microsoft\Internet Explorer\PageSetup", True)
+                    key = Registry.LocalMachine.OpenSubKey("Software\Microsoft\Internet Explorer\PageSetup", False)
                 End If
                 footer = key.GetValue("footer")
                 header = key.GetValue("header")
