@@ -864,9 +864,11 @@ Public Class frmSuperReportViewer
 
             Dim fs As New FileStream(gUserSettingsPath & "fsrvettings.bin", FileMode.Create)
             Dim bf As New BinaryFormatter()
-            bf.Serialize(fs, mFRVSettings)
-
-            fs.Close()
+            Try
+                bf.Serialize(fs, mFRVSettings)
+            Finally
+                fs.Close()
+            End Try
         Catch ex As Exception
 
         End Try
