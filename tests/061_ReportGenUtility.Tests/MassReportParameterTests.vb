@@ -51,4 +51,27 @@ Public Class MassReportParameterTests
         Assert.Empty(cmro.RanReports)
     End Sub
 
+    ''' <summary>
+    ''' A one-page report listed twice in a package gives its page twice.
+    ''' </summary>
+    <Fact>
+    Public Sub CombinedPagesKeepAReportListedTwice()
+        If Not LoggingService.LogService.IsInitialized Then LoggingService.LogService.InitSerilog("tests", Function(k) Nothing)
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "mrg" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(dir)
+        Try
+            Dim onePage As String = IO.Path.Combine(dir, "a.pdf"), merged As String = IO.Path.Combine(dir, "all.pdf")
+            Dim page As New EO.Pdf.PdfDocument
+            EO.Pdf.HtmlToPdf.ConvertHtml("<p>Balance Sheet</p>", page)
+            page.Save(onePage)
+            Dim erMsg As String = ""
+            Using g As New MassReportGenerator
+                Assert.True(g.CombinePages(New ArrayList From {onePage, onePage}, merged, erMsg), erMsg)
+            End Using
+            Assert.Equal(2, New EO.Pdf.PdfDocument(merged).Pages.Count)
+        Finally
+            IO.Directory.Delete(dir, True)
+        End Try
+    End Sub
+
 End Class
