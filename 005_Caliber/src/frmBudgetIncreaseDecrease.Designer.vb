@@ -51,8 +51,8 @@ Partial Class frmBudgetIncreaseDecrease
         Me.nudChange.EditValue = New Decimal(New Integer() {1, 0, 0, 0})
         Me.nudChange.Increment = New Decimal(New Integer() {1, 0, 0, 0})
         Me.nudChange.Location = New System.Drawing.Point(131, 59)
-        Me.nudChange.Maximum = New Decimal(New Integer() {0, 0, 0, 0})
-        Me.nudChange.Minimum = New Decimal(New Integer() {0, 0, 0, 0})
+        Me.nudChange.Maximum = New Decimal(New Integer() {1000000, 0, 0, 0})
+        Me.nudChange.Minimum = New Decimal(New Integer() {100, 0, 0, -2147483648})
         Me.nudChange.Name = "nudChange"
         Me.nudChange.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
         Me.nudChange.Size = New System.Drawing.Size(68, 20)
