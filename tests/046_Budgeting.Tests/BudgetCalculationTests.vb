@@ -59,4 +59,37 @@ Public Class BudgetCalculationTests
         Assert.Equal(Decimal.Parse(last, inv), row("Month11"))
     End Sub
 
+    <Fact>
+    Public Sub CategorySubtotal_SumsEveryCostCenter_WhenNoneIsChosen()
+        Dim table As New DataTable
+        For Each c In {"AccountID", "CostCenterID", "AccountType", "CategoryID"}
+            table.Columns.Add(c, GetType(Integer))
+        Next
+        For x = 0 To 11
+            table.Columns.Add("Month" & x, GetType(Decimal))
+        Next
+        table.Columns.Add("Budget Total", GetType(Decimal))
+        table.Rows.Add(5, 0, 0, 3, 100D).Item("Budget Total") = 100D
+        table.Rows.Add(6, 2, 0, 3, 50D).Item("Budget Total") = 50D
+        Dim subtotal = table.Rows.Add(-2, Nothing, Nothing, 3)
+        Using f = NewForm()
+            CType(Member(f, "bmiShowCategoryHeaders"), PropertyInfo).GetValue(f).Down = True
+            CType(Member(f, "mDT"), FieldInfo).SetValue(f, table)
+            CType(Member(f, "mNetTotalRow"), FieldInfo).SetValue(f, table.Rows.Add())
+            CType(Member(f, "mARCategories"), FieldInfo).SetValue(f, New List(Of SharedObjects.ComboObj) From {New SharedObjects.ComboObj(3, "Dues")})
+            CType(CType(Member(f, "dgBudget"), PropertyInfo).GetValue(f), DevExpress.XtraGrid.GridControl).DataSource = table
+            CType(Member(f, "ComputeIncomeExpenseTotals"), MethodInfo).Invoke(f, New Object() {13})
+        End Using
+        Assert.Equal({150D, 150D}, {subtotal("Month0"), subtotal("Budget Total")})
+    End Sub
+
+    <Fact>
+    Public Sub PercentChange_TakesADecrease()
+        Using a As New frmBudgetFromActuals(New ArrayList, 0), b As New frmBudgetIncreaseDecrease
+            Dim spins = {a, b}.Select(Function(frm) CType(frm.Controls.Find("nudChange", True)(0), DevExpress.XtraEditors.SpinEdit)).ToList()
+            spins.ForEach(Sub(s) s.EditValue = -10D)
+            Assert.Equal({-10D, -10D}, spins.Select(Function(s) s.Value))
+        End Using
+    End Sub
+
 End Class
