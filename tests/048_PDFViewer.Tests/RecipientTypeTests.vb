@@ -17,4 +17,14 @@ Public Class RecipientTypeTests
             Assert.False(CBool(c("pnlClientContacts").Enabled))
         End Using
     End Sub
+
+    ' A blank piece of the Other Recipients box (an empty box, or a trailing ";") is no recipient.
+    <Fact>
+    Public Sub EmailAlert_LeavesBlankRecipientsOut()
+        Using f As New PDFViewer.frmEmailAlert(New ArrayList)
+            f.Controls.Find("txtOtherRecipients", True)(0).Text = "owner@example.com; "
+            Dim list = GetType(PDFViewer.frmEmailAlert).GetMethod("BuildEmailAddressList", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, Nothing)
+            Assert.Equal({"owner@example.com"}, CType(list, ArrayList).Cast(Of String)())
+        End Using
+    End Sub
 End Class
