@@ -71,6 +71,7 @@ Partial Public Class frmBudgeting
                     .Label1.Text = "If you wish to apply an increase or decrease to the entire budget line, enter it here and click 'Next'.  Otherwise, enter 0.00 and click 'Next'."
                     .ShowDialog()
                     decFactor = .nudChange.Value
+                    .Dispose()
                 End With
 
                 ' A factor of 0 leaves the row, its total and the form state unchanged.
