@@ -30,10 +30,11 @@ Public Class ControlTests
     <InlineData("12", "a"c, False, False)>
     <InlineData("12", "-"c, False, False)>
     <InlineData("12", "-"c, True, True)>
-    Public Sub DecimalTextBox_FiltersKeys(text As String, key As Char, allowNegative As Boolean, accepted As Boolean)
+    <InlineData("12", "-"c, True, False, 1)>
+    Public Sub DecimalTextBox_FiltersKeys(text As String, key As Char, allowNegative As Boolean, accepted As Boolean, Optional caret As Integer = -1)
         Dim box As New DecimalBox With {.MaximumDecimalPlaces = 2, .AllowNegative = allowNegative}
         box.Text = text
-        box.SelectionStart = text.Length
+        box.SelectionStart = If(caret < 0, text.Length, caret)
         Assert.Equal(accepted, box.Press(key))
     End Sub
 
