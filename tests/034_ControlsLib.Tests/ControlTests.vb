@@ -103,4 +103,18 @@ Public Class ControlTests
         bar.Items(0).PerformClick()
         Assert.Equal(1, clicks)
     End Sub
+
+    <Fact>
+    Public Sub ToolStrip_ButtonHiddenAndShownAgainIsBackOnTheBar()
+        Dim f As New Form()
+        Dim strip As New DJToolStrip(f)
+        Dim b As New ToolStripButton("Refresh")
+        strip.Items.Add(b)
+        f.Controls.Add(strip)
+        Dim bar = strip.Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.OfType(Of ToolStrip)()).Single()
+        b.Visible = False
+        Assert.False(bar.Items(0).Available)
+        b.Visible = True
+        Assert.True(bar.Items(0).Available)
+    End Sub
 End Class
