@@ -22,6 +22,7 @@ Partial Class frmArchitecturalFee
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmArchitecturalFee))
         Me.txtDescription = New ControlsLib.DJTextBox()
         Me.Label1 = New System.Windows.Forms.Label()
@@ -29,7 +30,7 @@ Partial Class frmArchitecturalFee
         Me.Label2 = New System.Windows.Forms.Label()
         Me.txtAmount = New ControlsLib.DJTextBox()
         Me.btnClose = New ControlsLib.DJButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnSave = New ControlsLib.DJButton()
         Me.Label3 = New System.Windows.Forms.Label()
         Me.btnConfigureTypes = New ControlsLib.DJButton()
