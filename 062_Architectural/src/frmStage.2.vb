@@ -285,7 +285,7 @@ Partial Public Class frmStage
         Me.cboStageTypes.MaxDropDownItems = 7
         Me.cboStageTypes.Name = "cboStageTypes"
         Me.cboStageTypes.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
-        Me.cboStageTypes.Properties.Items.AddRange(New Object() {"Root Stage", "In Process", "Acceptance", "Rejection", "Follow Up", "Root Stage", "In Process", "Acceptance", "Rejection", "Follow Up", "Root Stage", "In Process", "Acceptance", "Rejection", "Follow Up", "Root Stage", "In Process", "Acceptance", "Rejection", "Follow Up", "Root Stage", "In Process", "Acceptance", "Rejection", "Follow Up", "Root Stage", "In Process", "Acceptance", "Rejection", "Follow Up", "Root Stage", "In Process", "Acceptance", "Rejection", "Follow Up", "Root Stage", "In Process", "Acceptance", "Rejection", "Follow Up", "Root Stage", "In Process", "Acceptance", "Rejection", "Follow Up", "Root Stage", "In Process", "Acceptance", "Rejection", "Follow Up", "Root Stage", "In Process", "Acceptance", "Rejection", "Follow Up", "Root Stage", "In Process", "Acceptance", "Rejection", "Follow Up"})
+        Me.cboStageTypes.Properties.Items.AddRange(New Object() {"Root Stage", "In Process", "Acceptance", "Rejection", "Follow Up"})
         Me.cboStageTypes.Size = New System.Drawing.Size(202, 20)
         Me.cboStageTypes.Sorted = False
         Me.cboStageTypes.TabIndex = 5
@@ -342,7 +342,7 @@ Partial Public Class frmStage
         Me.cboExpiryActions.MaxDropDownItems = 7
         Me.cboExpiryActions.Name = "cboExpiryActions"
         Me.cboExpiryActions.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
-        Me.cboExpiryActions.Properties.Items.AddRange(New Object() {"None", "APPROVE this Stage", "REJECT this Stage", "HOLD at this Stage", "None", "APPROVE this Stage", "REJECT this Stage", "HOLD at this Stage", "None", "APPROVE this Stage", "REJECT this Stage", "HOLD at this Stage", "None", "APPROVE this Stage", "REJECT this Stage", "HOLD at this Stage", "None", "APPROVE this Stage", "REJECT this Stage", "HOLD at this Stage", "None", "APPROVE this Stage", "REJECT this Stage", "HOLD at this Stage", "None", "APPROVE this Stage", "REJECT this Stage", "HOLD at this Stage", "None", "APPROVE this Stage", "REJECT this Stage", "HOLD at this Stage", "None", "APPROVE this Stage", "REJECT this Stage", "HOLD at this Stage", "None", "APPROVE this Stage", "REJECT this Stage", "HOLD at this Stage", "None", "APPROVE this Stage", "REJECT this Stage", "HOLD at this Stage", "None", "APPROVE this Stage", "REJECT this Stage", "HOLD at this Stage"})
+        Me.cboExpiryActions.Properties.Items.AddRange(New Object() {"None", "APPROVE this Stage", "REJECT this Stage", "HOLD at this Stage"})
         Me.cboExpiryActions.Size = New System.Drawing.Size(208, 20)
         Me.cboExpiryActions.Sorted = False
         Me.cboExpiryActions.TabIndex = 10
@@ -428,7 +428,7 @@ Partial Public Class frmStage
         Me.cboResponsibleParties.MaxDropDownItems = 7
         Me.cboResponsibleParties.Name = "cboResponsibleParties"
         Me.cboResponsibleParties.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
-        Me.cboResponsibleParties.Properties.Items.AddRange(New Object() {"Owner", "Mgmt Co / Manager", "Board", "ARC Committee", "Legal", "Local Government", "Vendor", "Other", "Owner", "Mgmt Co / Manager", "Board", "ARC Committee", "Legal", "Local Government", "Vendor", "Other", "Owner", "Mgmt Co / Manager", "Board", "ARC Committee", "Legal", "Local Government", "Vendor", "Other", "Owner", "Mgmt Co / Manager", "Board", "ARC Committee", "Legal", "Local Government", "Vendor", "Other", "Owner", "Mgmt Co / Manager", "Board", "ARC Committee", "Legal", "Local Government", "Vendor", "Other", "Owner", "Mgmt Co / Manager", "Board", "ARC Committee", "Legal", "Local Government", "Vendor", "Other", "Owner", "Mgmt Co / Manager", "Board", "ARC Committee", "Legal", "Local Government", "Vendor", "Other", "Owner", "Mgmt Co / Manager", "Board", "ARC Committee", "Legal", "Local Government", "Vendor", "Other", "Owner", "Mgmt Co / Manager", "Board", "ARC Committee", "Legal", "Local Government", "Vendor", "Other", "Owner", "Mgmt Co / Manager", "Board", "ARC Committee", "Legal", "Local Government", "Vendor", "Other", "Owner", "Mgmt Co / Manager", "Board", "ARC Committee", "Legal", "Local Government", "Vendor", "Other", "Owner", "Mgmt Co / Manager", "Board", "ARC Committee", "Legal", "Local Government", "Vendor", "Other"})
+        Me.cboResponsibleParties.Properties.Items.AddRange(New Object() {"Owner", "Mgmt Co / Manager", "Board", "ARC Committee", "Legal", "Local Government", "Vendor", "Other"})
         Me.cboResponsibleParties.Size = New System.Drawing.Size(202, 20)
         Me.cboResponsibleParties.Sorted = False
         Me.cboResponsibleParties.TabIndex = 18
