@@ -126,6 +126,7 @@ Public Class frmConfigureArchitecturalFeeTypes
 
                 If Not currentFeeType.Save(rtnMsg) Then
 
+                    currentFeeType.IsDeleted = False
                     MsgBox(rtnMsg, MsgBoxStyle.Exclamation, gBrandName)
                     Exit Sub
 
