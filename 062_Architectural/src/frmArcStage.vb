@@ -292,6 +292,7 @@ Public Class frmArcStage
                     Dim sMessage As String = ""
                     step1.IsDeleted = True
                     If Not step1.Save(mClientID, sMessage) Then
+                        step1.IsDeleted = False
                         MsgBox(sMessage, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
                     Else
                         ReloadSteps()
