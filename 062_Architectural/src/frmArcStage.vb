@@ -535,6 +535,7 @@ Public Class frmArcStage
         Try
             Dim frm As New frmSelecttypes(mArcStage)
             frm.ShowDialog()
+            frm.Dispose()
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
         End Try
