@@ -362,6 +362,7 @@ Public Class frmArcActions
                 mStage.Steps.Add(arcstep1)
 
             End If
+            ofrm.Dispose()
             'refresh the data source and grid
             SetStepDataSource()
         Catch ex As Exception
@@ -459,6 +460,7 @@ Public Class frmArcActions
                 mStage.Steps.Insert(row, arcstep1)
 
             End If
+            ofrm.Dispose()
             'refresh the data source and grid
             SetStepDataSource()
         Catch ex As Exception
