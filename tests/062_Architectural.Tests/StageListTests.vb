@@ -5,6 +5,8 @@ Public Class StageListTests
 
     <Theory>
     <InlineData("3|5|9", New Integer() {3, 5, 9})>
+    <InlineData("", New Integer() {})>
+    <InlineData(Nothing, New Integer() {})>
     Public Sub OtherStages_AreReadAsStageIDs(text As String, expected As Integer())
         Dim s As New Stage With {.OtherStages = text}
         Assert.Equal(expected, s.listOtherStages)
