@@ -123,6 +123,9 @@ Public Class WorkQueueJobTests
                         Assert.Equal("Fence requests", loaded.Name)
                         loaded.LoadStages()
                         Assert.Contains(loaded.Stages, Function(x) x.Name = "Committee review" AndAlso x.Duration = 30)
+                        ' Choosing it in the list makes it the process the form works on.
+                        list.SelectedItem = listed
+                        Assert.Same(loaded, Member(f, "curProcess"))
                     End Using
                 End Sub)
     End Sub
