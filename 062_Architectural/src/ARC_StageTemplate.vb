@@ -78,6 +78,7 @@ Public Class ARC_StageTemplate
       BuildParam.BuildParam(OleDbType.Integer, StageTemplateID, "@StageTemplateID")
     }
     DT.ExecuteSQL("UPDATE ARC_StageTemplates SET IsDeleted = 1, LastModified = GETDATE(), ModifiedBy = ? WHERE StageTemplateID = ?", eMsg, params)
+    If eMsg <> "" Then MsgBox(eMsg, MsgBoxStyle.Exclamation, "Delete Error")
   End Sub
 
 End Class
