@@ -78,6 +78,7 @@ Public Class ARC_StageDocument
       BuildParam.BuildParam(OleDbType.Integer, StageDocumentID, "@StageDocumentID")
     }
     DT.ExecuteSQL("UPDATE ARC_StageDocuments SET IsDeleted = 1, LastModified = GETDATE(), ModifiedBy = ? WHERE StageDocumentID = ?", eMsg, params)
+    If eMsg <> "" Then MsgBox(eMsg, MsgBoxStyle.Exclamation, "Delete Error")
   End Sub
 
 End Class
