@@ -821,8 +821,8 @@ Public Class Stage
 
     ''' <summary>
     ''' Removes the stage through the generic DeleteObject procedure, keyed by object type, stage ID
-    ''' and current user. Child lists and State are left as they are. Any error text is not returned
-    ''' to the caller.
+    ''' and current user. Child lists and State are left as they are. Any error text is shown in a
+    ''' message box.
     ''' </summary>
     Public Sub Delete()
         Dim eMsg As String = ""
@@ -830,6 +830,7 @@ Public Class Stage
 
         qry = "EXEC DeleteObject " & iNull(ObjectTypes.Architectural_Stage) & ", " & iNull(mStageID) & ", " & iNull(gUsr.RefID)
         DT.Update(qry, eMsg)
+        If eMsg <> "" Then MsgBox(eMsg, MsgBoxStyle.Exclamation, "Delete Error")
     End Sub
 #End Region
 End Class
