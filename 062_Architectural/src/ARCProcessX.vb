@@ -181,5 +181,6 @@ Public Class ARCProcessX
     ' unchanged.
     sql = "UPDATE ARC_Processes SET IsDeleted = 1, LastModified = GETDATE(), ModifiedBy = " & xNullFunctions.iNull(gUsr.RefID, 1, True) & " WHERE ProcessID = " & xNullFunctions.iNull(mProcessID, 1, True)
     DT.Update(sql, eMsg)
+    If eMsg <> "" Then MsgBox(eMsg, MsgBoxStyle.Exclamation, "Delete Error")
   End Sub
 End Class
