@@ -135,7 +135,9 @@ Public Class Integration
             If i.Succeeded AndAlso i.File IsNot Nothing Then
                 ms = New System.IO.MemoryStream()
                 ms.Write(i.File, 0, i.File.Length)
-                backImage = New System.Drawing.Bitmap(ms)
+                Using tmp As New System.Drawing.Bitmap(ms)
+                    backImage = New System.Drawing.Bitmap(tmp)
+                End Using
             Else
                 MsgBox("Check image could not be located (id=" & id & "). This is most likely because the source was an ePayment or PayLease payment where no check image exists.", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Image Not Found")
             End If
@@ -200,7 +202,9 @@ Public Class Integration
                             i = r.File(id, CheckSide.Back)
                             ms = New System.IO.MemoryStream()
                             ms.Write(i.File, 0, i.File.Length)
-                            backBmp = New System.Drawing.Bitmap(ms)
+                            Using tmp As New System.Drawing.Bitmap(ms)
+                                backBmp = New System.Drawing.Bitmap(tmp)
+                            End Using
 
                             ms.Close()  'this closes the stream to prevent enumerable errors so you can open and close an image more than once
                             ms.Dispose()
@@ -262,7 +266,9 @@ Public Class Integration
                                     i = r.File(c.CheckID, CheckSide.Back)
                                     ms = New System.IO.MemoryStream()
                                     ms.Write(i.File, 0, i.File.Length)
-                                    backBmp = New System.Drawing.Bitmap(ms)
+                                    Using tmp As New System.Drawing.Bitmap(ms)
+                                        backBmp = New System.Drawing.Bitmap(tmp)
+                                    End Using
 
                                     ms.Close()  'this closes the stream to prevent enumerable errors so you can open and close an image more than once
                                     ms.Dispose()
@@ -331,7 +337,9 @@ Public Class Integration
             If aImage.Succeeded AndAlso aImage.File IsNot Nothing Then
                 ms = New System.IO.MemoryStream()
                 ms.Write(aImage.File, 0, aImage.File.Length)
-                backBmp = New System.Drawing.Bitmap(ms)
+                Using tmp As New System.Drawing.Bitmap(ms)
+                    backBmp = New System.Drawing.Bitmap(tmp)
+                End Using
             End If
 
             If frontBmp IsNot Nothing And backBmp IsNot Nothing Then
