@@ -335,6 +335,7 @@ Namespace ACHClassesCAN
                     Dim BatchCreditAmountTotal As Decimal = 0.00
                     Dim BatchDebitAmountTotal As Decimal = 0.00
                     Dim TotalRoutingNumStr As String
+                    Dim entryStartLineCount As Integer = totalLineCount
                     For Each r6rec As Record6 In Me.Record6s
                         ' Only routing numbers longer than 7 characters reach the hash. The first
                         ' 8 digits after dashes are removed are added, so "123456789" adds
@@ -357,11 +358,12 @@ Namespace ACHClassesCAN
                             BatchCreditAmountTotal += r6rec.DecimalAmount
                         End If
                         ' The entry is counted before its record is generated, so a failing entry
-                        ' is already included when False is returned.
+                        ' is already included when False is returned. Its addenda are counted after.
                         TotalEntryCount += 1
                         If Not r6rec.GenerateRecordString(curbank, nachaSB, totalLineCount, FileCreationDate, FileCreationTime, RecordGroup, Me.OneTimeEntries, ermsg) Then
                             Return False
                         End If
+                        TotalEntryCount += r6rec.Record7s.Count
                     Next
                     ' Batch totals reach the file totals only after every entry in the batch was
                     ' written. On an earlier failure the builder still holds the partial batch,
@@ -378,9 +380,9 @@ Namespace ACHClassesCAN
                     Dim s2 As New StringBuilder()
                     s2.Append("8")
                     s2.Append(mr5ServiceClassCodeField)
-                    ' The entry count is the number of items in Record6s, the same set that was
-                    ' summed above.
-                    s2.Append(SharedObjects.Functions.PadValueLeft(CStr(Me.Record6s.Count), 6))
+                    ' The entry/addenda count is the number of entry and addenda lines written
+                    ' above.
+                    s2.Append(SharedObjects.Functions.PadValueLeft(CStr(totalLineCount - entryStartLineCount), 6))
                     s2.Append(SharedObjects.Functions.PadValueLeft(BatchEntryRoutingNumber, 10))
 
                     s2.Append(SharedObjects.Functions.PadValueMoney(BatchDebitAmountTotal, 12))
