@@ -120,15 +120,19 @@ Public Class ACHInverter
         Dim timer As System.Diagnostics.Stopwatch = System.Diagnostics.Stopwatch.StartNew
 
         Try
+            Dim newFile As FileStream = Nothing
+            Dim sw As StreamWriter = Nothing
+            Dim aFile As FileStream = Nothing
+            Dim sr As StreamReader = Nothing
             Try
 
                 Dim FI As FileInfo = New FileInfo(filename)
                 Dim newpath As String = ""
-                newpath = FI.DirectoryName & "\REVERSED_" & FI.Name.Replace(FI.Extension, "") & FI.Extension
-                Dim newFile As FileStream = New FileStream(newpath, FileMode.Create)
-                Dim sw As StreamWriter = New StreamWriter(newFile)
-                Dim aFile As FileStream = New FileStream(filename, FileMode.Open)
-                Dim sr As StreamReader = New StreamReader(aFile)
+                newpath = FI.DirectoryName & "\REVERSED_" & Path.GetFileNameWithoutExtension(FI.Name) & FI.Extension
+                newFile = New FileStream(newpath, FileMode.Create)
+                sw = New StreamWriter(newFile)
+                aFile = New FileStream(filename, FileMode.Open)
+                sr = New StreamReader(aFile)
                 Dim ACHline As String = ""
 
                 While sr.EndOfStream = False
@@ -173,6 +177,11 @@ Public Class ACHInverter
             Catch ex As Exception
                 ermsg = ex.Message
                 Return False
+            Finally
+                CloseQuietly(sr)
+                CloseQuietly(aFile)
+                CloseQuietly(sw)
+                CloseQuietly(newFile)
             End Try
             Return True
         Catch ex As Exception
