@@ -308,12 +308,12 @@ Public Class frmACHPendingBatches
                     Dim al(1) As OleDb.OleDbParameter
                     ' Dim al(1) creates two slots, indexes 0 and 1, holding @BatchID then @UserID.
                     Dim p As OleDb.OleDbParameter = New OleDb.OleDbParameter
-                    p.DbType = DbType.Int16
+                    p.DbType = DbType.Int32
                     p.ParameterName = "@BatchID"
                     p.Value = iBatchID
                     al(0) = p
                     p = New OleDb.OleDbParameter
-                    p.DbType = DbType.Int16
+                    p.DbType = DbType.Int32
                     p.ParameterName = "@UserID"
                     p.Value = gUsr.RefID
                     al(1) = p
