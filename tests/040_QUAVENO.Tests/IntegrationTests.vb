@@ -9,6 +9,12 @@ Public Class PendingTransactionTests
         Dim sdk As New TALBERO.DataVault.Sdk.PendingTransaction With {.TransactionAmount = 25D, .TransactionType = type, .AccountNumber = 123D, .CheckNumber = 7D, .TrancodeID = "4"}
         Assert.Equal(expected, New QUAVENO.PendingTransaction(sdk).TransactionAmount)
     End Sub
+
+    <Fact>
+    Public Sub ATransactionWithoutACheckNumber_IsWrappedWithCheckNumberZero()
+        Dim sdk As New TALBERO.DataVault.Sdk.PendingTransaction With {.TransactionAmount = 25D, .TransactionType = "D", .AccountNumber = 123D, .TrancodeID = "4"}
+        Assert.Equal(0, New QUAVENO.PendingTransaction(sdk).CheckNumber)
+    End Sub
 End Class
 
 Public Class IntegrationTests
