@@ -75,6 +75,22 @@ Public Class AchRecordTests
         Assert.Equal("121000350000000", line.Substring(79, 15))
     End Sub
 
+    <Fact>
+    Public Sub Reversal_OfAFileWithoutExtension_TurnsDebitsIntoCredits()
+        Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
+        IO.Directory.CreateDirectory(dir)
+        Dim reversed = dir & "\REVERSED_ach"
+        Try
+            IO.File.WriteAllLines(IO.Path.Combine(dir, "ach"), {"627123456789", "622987654321"})
+            Dim er = ""
+            Assert.True(New ACHInverter().InvertfileCD(IO.Path.Combine(dir, "ach"), er), er)
+            Assert.Equal({"622123456789", "627987654321"}, IO.File.ReadAllLines(reversed))
+        Finally
+            IO.File.Delete(reversed)
+            IO.Directory.Delete(dir, True)
+        End Try
+    End Sub
+
     <Theory>
     <InlineData(CouponTypes.SouthData, True)>
     <InlineData(CouponTypes.SouthDataStatementsQrCode, False)>
