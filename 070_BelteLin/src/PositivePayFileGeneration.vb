@@ -473,7 +473,12 @@ nextentry:
                 erMsg = ex.Message
                 Return False
             Finally
+                Try
+                    If sw IsNot Nothing Then sw.Close()
+                    If fout IsNot Nothing Then fout.Close()
+                Catch ex As Exception
 
+                End Try
             End Try
 
             Return True
