@@ -2584,15 +2584,20 @@ LANGUAGE sql STABLE AS $$
   SELECT b.* FROM BillingRecords b JOIN UnitAccounts ua ON ua.ClientID = b.ClientID WHERE ua.UnitAccountID = $1 AND NOT b.IsDeleted ORDER BY b.Name
 $$;
 
--- frmSelectClientContactEmails: "EXEC GetClientContactGroupsAndEmailAddresses <ClientID>" -> the client's
--- contact groups (GroupID, GroupName); the callers read the group members' e-mails as a second table.
-CREATE OR REPLACE FUNCTION GetClientContactGroupsAndEmailAddresses(p_ClientID integer) RETURNS TABLE (GroupID integer, GroupName varchar, Email varchar)
-LANGUAGE sql STABLE AS $$
-  SELECT g.GroupID, g.GroupName::varchar, e.Email::varchar
-  FROM ContactGroups g LEFT JOIN LinkContactToContactGroup l ON l.ContactGroupID = g.GroupID
-  LEFT JOIN Emails e ON e.RefType = 25 AND e.RefID = l.ContactID AND NOT e.IsDeleted
-  WHERE g.ClientID = $1 AND NOT g.IsDeleted ORDER BY g.GroupName
-$$;
+-- frmSelectClientContactEmails, MassReportGenerator: "EXEC GetClientContactGroupsAndEmailAddresses <ClientID>" -> the
+-- client's contact groups (GroupID, GroupName), then the group members' e-mails (GroupID, Email) as a second table.
+-- (Its first form returned one joined table: dropped, as a return type can't be replaced.)
+DROP FUNCTION IF EXISTS GetClientContactGroupsAndEmailAddresses(integer);
+CREATE OR REPLACE FUNCTION GetClientContactGroupsAndEmailAddresses(p_ClientID integer)
+RETURNS SETOF refcursor LANGUAGE plpgsql AS $$
+BEGIN
+  RETURN NEXT tsql_open('getclientcontactgroups_groups', 'SELECT g.GroupID, g.GroupName FROM ContactGroups g
+    WHERE g.ClientID = $1[1]::integer AND NOT g.IsDeleted ORDER BY g.GroupName', p_ClientID::text);
+  RETURN NEXT tsql_open('getclientcontactgroups_emails', 'SELECT g.GroupID, e.Email FROM ContactGroups g
+    JOIN LinkContactToContactGroup l ON l.ContactGroupID = g.GroupID AND NOT l.IsDeleted
+    JOIN Emails e ON e.RefType = 25 AND e.RefID = l.ContactID AND NOT e.IsDeleted
+    WHERE g.ClientID = $1[1]::integer AND NOT g.IsDeleted ORDER BY g.GroupID, e.Email', p_ClientID::text);
+END $$;
 
 -- DirectoryListingOption: "EXEC GetClientDirectoryListOptOutOptions <ClientID>, <ListingObjectType>".
 CREATE OR REPLACE FUNCTION GetClientDirectoryListOptOutOptions(p_ClientID integer, p_ListingObjectType integer) RETURNS SETOF DirectoryListingOptions

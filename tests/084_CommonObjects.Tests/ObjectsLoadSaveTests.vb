@@ -100,6 +100,24 @@ Public Class ObjectsLoadSaveTests
         Assert.Equal({"Kept Member"}, c.Contacts.Cast(Of ClientContactXXX).Select(Function(x) x.Name).ToArray())
     End Sub
 
+    ' A report group's recipients (frmManageReportGroups): the association's contact groups are offered with their
+    ' members' e-mail addresses.
+    <Fact>
+    Public Sub ContactGroupRecipients_ListEachGroupWithItsMembersAddresses()
+        Dim clientID As Integer = NewClient("Aspen Ridge HOA")
+        Dim boardID As Integer = NewID("INSERT INTO ContactGroups (GroupName, ClientID) VALUES ('Board', " & clientID & ") RETURNING GroupID")
+        Dim contactID As Integer = NewID("INSERT INTO ClientContacts (ClientID, Name) VALUES (" & clientID & ", 'Ann Reyes') RETURNING ClientContactID")
+        NewID("INSERT INTO Emails (RefType, RefID, Email) VALUES (25, " & contactID & ", 'ann@example.com') RETURNING EmailID")
+        NewID("INSERT INTO LinkContactToContactGroup (ContactGroupID, ContactID) VALUES (" & boardID & ", " & contactID & ") RETURNING ID")
+        Using f As New frmSelectClientContactEmails(clientID, "")
+            f.Show()
+            Dim groups = CType(f.Controls.Find("clstCCGroups", True)(0), DevExpress.XtraEditors.CheckedListBoxControl)
+            Assert.Equal(1, groups.Items.Count)
+            Dim board As ContactGroupEmails = groups.Items(0).Value
+            Assert.Equal({"Board", "ann@example.com"}, {board.GroupName, String.Join(";", board.EmailAddresses)})
+        End Using
+    End Sub
+
     <Fact>
     Public Sub VendorNote_SavedWithAJobRating_ReadsBackItsRating()
         Dim er As String = ""
