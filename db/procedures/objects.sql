@@ -2378,7 +2378,7 @@ BEGIN
     (62, 'maintenancecategories', 'categoryid'), (67, 'versions', 'versionid'), (68, 'versionchanges', 'changeid'),
     (69, 'delinquencystages', 'stageid'), (70, 'deposits', 'depositid'), (71, 'deposititems', 'deposititemid'), (72, 'insurance', 'insuranceid'),
     (74, 'depositslipsettings', 'id'), (75, 'multiunitowners', 'muoid'), (76, 'fieldcodes', 'fieldcodeid'), (79, 'phones', 'phoneid'),
-    (80, 'emails', 'emailid'), (83, 'gldeposits', 'gldepositid'), (84, 'scheduleitems', 'itemid'), (90, 'applicants', 'applicantid'),
+    (80, 'emails', 'emailid'), (83, 'gldeposits', 'gldepositid'), (84, 'scheduleitems', 'itemid'), (86, 'arc_stages', 'stageid'), (90, 'applicants', 'applicantid'),
     (92, 'contactgroups', 'groupid'), (97, 'documents', 'documentid')) AS m(o, t, k)
   WHERE m.o = p_ObjectType;
   IF t IS NULL OR to_regclass(t) IS NULL THEN RETURN; END IF;
