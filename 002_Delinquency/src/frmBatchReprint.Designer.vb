@@ -22,6 +22,7 @@ Partial Class frmBatchReprint
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmBatchReprint))
         Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
@@ -31,7 +32,7 @@ Partial Class frmBatchReprint
         Me.colProcessedBy = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colLetterCount = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colFill = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.dtpSince = New ControlsLib.BMDatePicker()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.btnSelect = New ControlsLib.DJButton()

@@ -22,13 +22,14 @@ Partial Class frmBatchReprintItems
 	'Do not modify it using the code editor.
 	<System.Diagnostics.DebuggerStepThrough()>
 	Private Sub InitializeComponent()
+		Me.components = New System.ComponentModel.Container()
 		Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmBatchReprintItems))
-		Me.ImageList1 = New System.Windows.Forms.ImageList()
+		Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
 		Me.Label1 = New System.Windows.Forms.Label()
 		Me.btnSelect = New ControlsLib.DJButton()
 		Me.btnClose = New ControlsLib.DJButton()
 		Me.clbItems = New ControlsLib.TGCheckedListBox()
-		Me.ImageList2 = New System.Windows.Forms.ImageList()
+		Me.ImageList2 = New System.Windows.Forms.ImageList(Me.components)
 		Me.chkUncheckAll = New ControlsLib.TGCheckBox()
 		Me.chkCheckAll = New ControlsLib.TGCheckBox()
 		CType(Me.btnSelect, System.ComponentModel.ISupportInitialize).BeginInit()

@@ -22,10 +22,11 @@ Partial Class frmConfigClientDelinquencyProcess
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmConfigClientDelinquencyProcess))
         Me.clbPostingCodes = New ControlsLib.TGCheckedListBox()
         Me.btnClose = New ControlsLib.DJButton()
-        Me.ImageList2 = New System.Windows.Forms.ImageList()
+        Me.ImageList2 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnSave = New ControlsLib.DJButton()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.lblProcessName = New System.Windows.Forms.Label()

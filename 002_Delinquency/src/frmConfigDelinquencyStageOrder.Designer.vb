@@ -22,6 +22,7 @@ Partial Class frmConfigDelinquencyStageOrder
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim DataGridViewCellStyle8 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmConfigDelinquencyStageOrder))
         Me.dgStages = New System.Windows.Forms.DataGridView()
@@ -32,7 +33,7 @@ Partial Class frmConfigDelinquencyStageOrder
         Me.btnUp = New ControlsLib.DJButton()
         Me.btnDown = New ControlsLib.DJButton()
         Me.btnSave = New ControlsLib.DJButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnCancel = New ControlsLib.DJButton()
         Me.Label1 = New System.Windows.Forms.Label()
         CType(Me.dgStages, System.ComponentModel.ISupportInitialize).BeginInit()

@@ -22,6 +22,7 @@ Partial Class frmConfigureInterestProcess
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmConfigureInterestProcess))
         Me.clbPostingCodes = New ControlsLib.TGCheckedListBox()
         Me.cmbInterestPostingCode = New ControlsLib.BMComboBox()
@@ -43,7 +44,7 @@ Partial Class frmConfigureInterestProcess
         Me.Label10 = New System.Windows.Forms.Label()
         Me.cmbInterestPeriods = New ControlsLib.BMComboBox()
         Me.btnSave = New ControlsLib.DJButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnCancel = New ControlsLib.DJButton()
         Me.rdoByCharge = New System.Windows.Forms.RadioButton()
         Me.rdoSelected = New System.Windows.Forms.RadioButton()

@@ -22,6 +22,7 @@ Partial Class frmConfigureLateFeeProcess
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmConfigureLateFeeProcess))
         Me.clbPostingCodes = New ControlsLib.TGCheckedListBox()
         Me.cmbLateFeePostingCode = New ControlsLib.BMComboBox()
@@ -44,7 +45,7 @@ Partial Class frmConfigureLateFeeProcess
         Me.txtPercent = New ControlsLib.DJTextBox()
         Me.chkOnePerMonth = New ControlsLib.TGCheckBox()
         Me.btnSave = New ControlsLib.DJButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnCancel = New ControlsLib.DJButton()
         CType(Me.clbPostingCodes, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.cmbLateFeePostingCode, System.ComponentModel.ISupportInitialize).BeginInit()

@@ -22,10 +22,11 @@ Partial Class frmDelinquencyFeeType : Inherits DevExpress.XtraEditors.XtraForm
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmDelinquencyFeeType))
         Me.Label1 = New System.Windows.Forms.Label()
         Me.txtFeeName = New ControlsLib.DJTextBox()
-        Me.ImageList2 = New System.Windows.Forms.ImageList()
+        Me.ImageList2 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnClose = New ControlsLib.DJButton()
         Me.btnSave = New ControlsLib.DJButton()
         CType(Me.txtFeeName.Properties, System.ComponentModel.ISupportInitialize).BeginInit()

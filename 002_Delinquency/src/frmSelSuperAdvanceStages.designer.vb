@@ -24,10 +24,11 @@ Partial Class frmSelSuperAdvanceStages
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmSelSuperAdvanceStages))
         Me.Label1 = New System.Windows.Forms.Label()
         Me.btnSave = New ControlsLib.DJButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnCancel = New ControlsLib.DJButton()
         Me.dgStages = New ControlsLib.DJDataGridView()
         Me.colSel = New System.Windows.Forms.DataGridViewCheckBoxColumn()
@@ -35,7 +36,7 @@ Partial Class frmSelSuperAdvanceStages
         Me.colStageName = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colStageCode = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colFill = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.ImageList2 = New System.Windows.Forms.ImageList()
+        Me.ImageList2 = New System.Windows.Forms.ImageList(Me.components)
         Me.chkUncheckAll = New ControlsLib.TGCheckBox()
         Me.chkCheckAll = New ControlsLib.TGCheckBox()
         CType(Me.btnSave, System.ComponentModel.ISupportInitialize).BeginInit()
