@@ -22,13 +22,14 @@ Partial Class frmAlertSubscriptions
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmAlertSubscriptions))
         Me.dgAlerts = New ControlsLib.DJDataGridView()
         Me.DataGridViewTextBoxColumn2 = New System.Windows.Forms.DataGridViewCheckBoxColumn()
         Me.DataGridViewTextBoxColumn1 = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.Parameters = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colBlank = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnCancel = New ControlsLib.DJButton()
         Me.lblDesc = New System.Windows.Forms.Label()
         Me.btnSave = New ControlsLib.DJButton()

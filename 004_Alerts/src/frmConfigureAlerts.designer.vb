@@ -22,6 +22,7 @@ Partial Class frmConfigureAlerts
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmConfigureAlerts))
         Me.dgAlerts = New ControlsLib.DJDataGridView()
         Me.colAlertType = New System.Windows.Forms.DataGridViewTextBoxColumn()
@@ -32,7 +33,7 @@ Partial Class frmConfigureAlerts
         Me.cmConfigAdd = New System.Windows.Forms.ToolStripMenuItem()
         Me.cmConfigEdit = New System.Windows.Forms.ToolStripMenuItem()
         Me.cmConfigDelete = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.dgStaticAlerts = New ControlsLib.DJDataGridView()
         Me.DataGridViewTextBoxColumn2 = New System.Windows.Forms.DataGridViewCheckBoxColumn()
         Me.DataGridViewTextBoxColumn1 = New System.Windows.Forms.DataGridViewTextBoxColumn()
