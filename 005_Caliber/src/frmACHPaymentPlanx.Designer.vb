@@ -23,6 +23,7 @@ Partial Class frmACHPaymentPlanx
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim EditorButtonImageOptions1 As DevExpress.XtraEditors.Controls.EditorButtonImageOptions = New DevExpress.XtraEditors.Controls.EditorButtonImageOptions()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmACHPaymentPlanx))
         Me.Label1 = New System.Windows.Forms.Label()
@@ -38,7 +39,7 @@ Partial Class frmACHPaymentPlanx
         Me.dtpEnd = New ControlsLib.BMDatePicker()
         Me.Label4 = New System.Windows.Forms.Label()
         Me.btnSave = New ControlsLib.DJButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnCancel = New ControlsLib.DJButton()
         Me.Label5 = New System.Windows.Forms.Label()
         Me.clstPostingCodes = New ControlsLib.TGCheckedListBox()

@@ -6,6 +6,7 @@ Partial Class frmAPAutomation
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim GridLevelNode1 As DevExpress.XtraGrid.GridLevelNode = New DevExpress.XtraGrid.GridLevelNode()
         Dim GridLevelNode2 As DevExpress.XtraGrid.GridLevelNode = New DevExpress.XtraGrid.GridLevelNode()
         Dim GridLevelNode3 As DevExpress.XtraGrid.GridLevelNode = New DevExpress.XtraGrid.GridLevelNode()
@@ -54,7 +55,7 @@ Partial Class frmAPAutomation
         Me.dateFilterTo_DateEdit = New DevExpress.XtraEditors.DateEdit()
         Me.dateFilter_Button = New DevExpress.XtraEditors.SimpleButton()
         Me.btnPrint = New DevExpress.XtraEditors.SimpleButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.dateFilterContainerBig_StackPanel = New DevExpress.Utils.Layout.StackPanel()
         Me.dateFilterContainerSmall_StackPanel = New DevExpress.Utils.Layout.StackPanel()
         Me.dateFilterFrom_DateEdit = New DevExpress.XtraEditors.DateEdit()

@@ -6,6 +6,7 @@ Partial Class frmAREntry
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmAREntry))
         Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
@@ -28,7 +29,7 @@ Partial Class frmAREntry
         Me.txtDescription = New ControlsLib.BMMultiLineTextBox()
         Me.Label6 = New System.Windows.Forms.Label()
         Me.btnCancel = New ControlsLib.DJButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnSaveExit = New ControlsLib.DJButton()
         Me.btnSaveNew = New ControlsLib.DJButton()
         Me.cboPaymentType = New DevExpress.XtraEditors.ComboBoxEdit()

@@ -22,6 +22,7 @@ Partial Class frmAREntryCOE
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmAREntryCOE))
         Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
@@ -44,7 +45,7 @@ Partial Class frmAREntryCOE
         Me.txtDescription = New ControlsLib.BMMultiLineTextBox()
         Me.Label6 = New System.Windows.Forms.Label()
         Me.btnCancel = New ControlsLib.DJButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnSaveExit = New ControlsLib.DJButton()
         Me.btnSaveNew = New ControlsLib.DJButton()
         Me.cboPaymentType = New ControlsLib.BMComboBox()

@@ -22,6 +22,7 @@ Partial Class frmAccountingBasis
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmAccountingBasis))
         Me.pnlAR = New DevExpress.XtraEditors.PanelControl()
         Me.rARAccrual = New ControlsLib.BMRadioButton()
@@ -32,7 +33,7 @@ Partial Class frmAccountingBasis
         Me.rAPCash = New ControlsLib.BMRadioButton()
         Me.Label5 = New System.Windows.Forms.Label()
         Me.Label2 = New System.Windows.Forms.Label()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnSave = New ControlsLib.DJButton()
         CType(Me.pnlAR, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.pnlAR.SuspendLayout()

@@ -22,6 +22,7 @@ Partial Class frmArchitecturalTypes
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmArchitecturalTypes))
         Me.lstFeeTypes = New ControlsLib.TGListBox()
         Me.cmTypes = New System.Windows.Forms.ContextMenuStrip()
@@ -30,7 +31,7 @@ Partial Class frmArchitecturalTypes
         Me.DeleteFeeTypeToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.Label2 = New System.Windows.Forms.Label()
         Me.btnClose = New ControlsLib.DJButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.pnlFeeTypes = New DevExpress.XtraEditors.PanelControl()
         Me.tsMainContainer = New DevExpress.XtraBars.StandaloneBarDockControl()
         Me.barMain = New DevExpress.XtraBars.BarManager()

@@ -22,13 +22,14 @@ Partial Class frmBilling
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmBilling))
         Me.dgMain = New ControlsLib.BMDataGridView()
         Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip()
         Me.RemoveEntryToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.gvmain = New DevExpress.XtraGrid.Views.Grid.GridView()
         Me.btnPost = New ControlsLib.DJButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnCancel = New ControlsLib.DJButton()
         Me.chkAutoApply = New ControlsLib.TGCheckBox()
         Me.BarManager1 = New DevExpress.XtraBars.BarManager()

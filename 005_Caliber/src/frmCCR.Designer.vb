@@ -22,6 +22,7 @@ Partial Class frmCCR
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmCCR))
         Me.Label1 = New System.Windows.Forms.Label()
         Me.txtCode = New ControlsLib.DJTextBox()
@@ -30,7 +31,7 @@ Partial Class frmCCR
         Me.Label3 = New System.Windows.Forms.Label()
         Me.Label4 = New System.Windows.Forms.Label()
         Me.btnSave = New ControlsLib.DJButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnClose = New ControlsLib.DJButton()
         Me.btnRight = New ControlsLib.DJButton()
         Me.btnLeft = New ControlsLib.DJButton()

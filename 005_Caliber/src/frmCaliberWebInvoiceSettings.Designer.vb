@@ -22,6 +22,7 @@ Partial Class frmCaliberWebInvoiceSettings
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmCaliberWebInvoiceSettings))
         Me.rStage = New System.Windows.Forms.RadioButton()
         Me.Label1 = New System.Windows.Forms.Label()
@@ -40,7 +41,7 @@ Partial Class frmCaliberWebInvoiceSettings
         Me.Label9 = New System.Windows.Forms.Label()
         Me.chkCheck = New ControlsLib.TGCheckBox()
         Me.chkStub = New ControlsLib.TGCheckBox()
-        Me.ImageList2 = New System.Windows.Forms.ImageList()
+        Me.ImageList2 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnCancel = New ControlsLib.DJButton()
         Me.btnSave = New ControlsLib.DJButton()
         Me.MemoEdit1 = New DevExpress.XtraEditors.MemoEdit()

@@ -22,9 +22,10 @@ Partial Class frmChangeUnitInformation
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmChangeUnitInformation))
         Dim SerializableAppearanceObject1 As DevExpress.Utils.SerializableAppearanceObject = New DevExpress.Utils.SerializableAppearanceObject()
-        Me.ImageList2 = New System.Windows.Forms.ImageList()
+        Me.ImageList2 = New System.Windows.Forms.ImageList(Me.components)
         Me.ofd1 = New System.Windows.Forms.OpenFileDialog()
         Me.ofdPictures = New System.Windows.Forms.OpenFileDialog()
         Me.txtLotNumber = New ControlsLib.DJTextBox()

@@ -22,6 +22,7 @@ Partial Class frmCommonAreas
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmCommonAreas))
         Me.Panel1 = New System.Windows.Forms.Panel()
         Me.ToolStrip1 = New ControlsLib.DJToolStrip()
@@ -53,7 +54,7 @@ Partial Class frmCommonAreas
         Me.NewAdhocMaintenanceIssueToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripSeparator()
         Me.CloseMenuToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.Panel1.SuspendLayout()
         Me.ToolStrip1.SuspendLayout()
         Me.pnlMain.SuspendLayout()

@@ -22,6 +22,7 @@ Partial Class frmConfigClientArchitectural
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmConfigClientArchitectural))
@@ -38,7 +39,7 @@ Partial Class frmConfigClientArchitectural
         Me.colStageCode = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colNumberOfDays = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colFill2 = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnSave = New ControlsLib.DJButton()
         Me.btnClose = New ControlsLib.DJButton()
         Me.btnReset = New ControlsLib.DJButton()

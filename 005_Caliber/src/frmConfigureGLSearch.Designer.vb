@@ -22,11 +22,12 @@ Partial Class frmConfigureGLSearch
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmConfigureGLSearch))
         Me.pbColumnsMoveDown = New System.Windows.Forms.PictureBox()
         Me.pbColumnsMoveUp = New System.Windows.Forms.PictureBox()
         Me.btnSave = New ControlsLib.DJButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnCancel = New ControlsLib.DJButton()
         Me.clstResultsColumns = New ControlsLib.TGCheckedListBox()
         Me.Label2 = New System.Windows.Forms.Label()

@@ -22,6 +22,7 @@ Partial Class frmConfigureOwnerSearch
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmConfigureOwnerSearch))
         Me.chkShowClientSelector = New ControlsLib.TGCheckBox()
         Me.chkIncludePriorOwners = New ControlsLib.TGCheckBox()
@@ -29,7 +30,7 @@ Partial Class frmConfigureOwnerSearch
         Me.clstSearchBoxes = New ControlsLib.TGCheckedListBox()
         Me.clstResultsColumns = New ControlsLib.TGCheckedListBox()
         Me.Label2 = New System.Windows.Forms.Label()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.ToolTip1 = New System.Windows.Forms.ToolTip()
         Me.pbColumnsMoveDown = New System.Windows.Forms.PictureBox()
         Me.pbColumnsMoveUp = New System.Windows.Forms.PictureBox()

@@ -31,9 +31,10 @@ Partial Class frmContact
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmContact))
         Me.btnCancel = New DevExpress.XtraEditors.SimpleButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnSave = New DevExpress.XtraEditors.SimpleButton()
         Me.uCnt = New ucDXContact()
         Me.PanelControl1 = New DevExpress.XtraEditors.PanelControl()

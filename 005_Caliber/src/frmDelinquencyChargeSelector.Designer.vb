@@ -22,6 +22,7 @@ Partial Class frmDelinquencyChargeSelector
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmDelinquencyChargeSelector))
         Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
@@ -38,10 +39,10 @@ Partial Class frmDelinquencyChargeSelector
         Me.Label1 = New ControlsLib.DJLabel()
         Me.Label2 = New ControlsLib.DJLabel()
         Me.btnSave = New ControlsLib.DJButton()
-        Me.ImageList2 = New System.Windows.Forms.ImageList()
+        Me.ImageList2 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnCancel = New ControlsLib.DJButton()
         Me.lblUnitAccount = New ControlsLib.DJLabel()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.cbCheck = New DevExpress.XtraEditors.CheckEdit()
         Me.cbUncheck = New DevExpress.XtraEditors.CheckEdit()
         CType(Me.cmbTransactionAccounts, System.ComponentModel.ISupportInitialize).BeginInit()

@@ -6,6 +6,7 @@ Partial Class frmEmailAlert
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmEmailAlert))
         Dim DataGridViewCellStyle5 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim DataGridViewCellStyle6 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
@@ -33,7 +34,7 @@ Partial Class frmEmailAlert
         Me.colClient = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colEnd = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.btnSend = New ControlsLib.DJButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnClose = New ControlsLib.DJButton()
         Me.Label2 = New System.Windows.Forms.Label()
         Me.btnAttach = New ControlsLib.DJButton()

@@ -22,6 +22,7 @@ Partial Class frmHearing
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmHearing))
         Me.Label1 = New System.Windows.Forms.Label()
         Me.dpHearingDate = New ControlsLib.BMDatePicker()
@@ -31,7 +32,7 @@ Partial Class frmHearing
         Me.txtNotes = New ControlsLib.BMMultiLineTextBox()
         Me.Label4 = New System.Windows.Forms.Label()
         Me.btnSave = New ControlsLib.DJButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnCancel = New ControlsLib.DJButton()
         Me.dpHearingTime = New DevExpress.XtraEditors.TimeEdit()
         CType(Me.dpHearingDate, System.ComponentModel.ISupportInitialize).BeginInit()

@@ -22,6 +22,7 @@ Partial Class frmLockboxReports
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim DataGridViewCellStyle5 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim DataGridViewCellStyle6 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim DataGridViewCellStyle7 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
@@ -36,7 +37,7 @@ Partial Class frmLockboxReports
         Me.dtpFrom = New ControlsLib.BMDatePicker()
         Me.cmbBank = New ControlsLib.BMComboBox()
         Me.btnClose = New ControlsLib.DJButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnView = New ControlsLib.DJButton()
         Me.btnLoad = New ControlsLib.DJButton()
         Me.Label1 = New System.Windows.Forms.Label()

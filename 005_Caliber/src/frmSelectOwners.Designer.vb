@@ -22,6 +22,7 @@ Partial Class frmSelectOwners
 	'Do not modify it using the code editor.
 	<System.Diagnostics.DebuggerStepThrough()> _
 	Private Sub InitializeComponent()
+		Me.components = New System.ComponentModel.Container()
 		Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmSelectOwners))
 		Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
 		Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
@@ -29,7 +30,7 @@ Partial Class frmSelectOwners
 		Dim DataGridViewCellStyle4 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
 		Me.Panel1 = New System.Windows.Forms.Panel()
 		Me.btnSelect = New ControlsLib.DJButton()
-		Me.ImageList1 = New System.Windows.Forms.ImageList()
+		Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
 		Me.btnCancel = New ControlsLib.DJButton()
 		Me.dgMain = New ControlsLib.DJDataGridView()
 		Me.colCheck = New System.Windows.Forms.DataGridViewCheckBoxColumn()

@@ -22,6 +22,7 @@ Partial Class frmTALBEROAccountRequestInfo
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmTALBEROAccountRequestInfo))
         Me.LabelControl18 = New DevExpress.XtraEditors.LabelControl()
         Me.txtAccountPurpose = New DevExpress.XtraEditors.TextEdit()
@@ -34,7 +35,7 @@ Partial Class frmTALBEROAccountRequestInfo
         Me.TextEdit1 = New DevExpress.XtraEditors.TextEdit()
         Me.LabelControl22 = New DevExpress.XtraEditors.LabelControl()
         Me.TextEdit3 = New DevExpress.XtraEditors.TextEdit()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnProcess = New ControlsLib.DJButton()
         Me.btnCancel = New ControlsLib.DJButton()
         CType(Me.txtAccountPurpose.Properties, System.ComponentModel.ISupportInitialize).BeginInit()

@@ -22,6 +22,7 @@ Partial Class frmTALBEROClientInfo
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmTALBEROClientInfo))
         Me.LabelControl8 = New DevExpress.XtraEditors.LabelControl()
         Me.txtHOALegalName = New DevExpress.XtraEditors.TextEdit()
@@ -44,7 +45,7 @@ Partial Class frmTALBEROClientInfo
         Me.TextEdit2 = New DevExpress.XtraEditors.TextEdit()
         Me.LabelControl17 = New DevExpress.XtraEditors.LabelControl()
         Me.cmbFrequency = New DevExpress.XtraEditors.ComboBoxEdit()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnCancel = New DevExpress.XtraEditors.SimpleButton()
         Me.btnNext = New DevExpress.XtraEditors.SimpleButton()
         Me.btnBack = New DevExpress.XtraEditors.SimpleButton()

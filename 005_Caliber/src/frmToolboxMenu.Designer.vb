@@ -22,8 +22,9 @@ Partial Class frmToolboxMenu
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmToolboxMenu))
-        Me.imageList1 = New System.Windows.Forms.ImageList()
+        Me.imageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.clstToolboxes = New ControlsLib.TGCheckedListBox()
         Me.pnlHolder = New DevExpress.XtraEditors.PanelControl()
         Me.Caliber_DevDataSet1 = New Caliber.Caliber_DevDataSet()

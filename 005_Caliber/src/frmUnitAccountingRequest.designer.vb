@@ -22,6 +22,7 @@ Partial Class frmUnitAccountingRequest
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim DataGridViewCellStyle3 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
@@ -49,7 +50,7 @@ Partial Class frmUnitAccountingRequest
         Me.Label8 = New System.Windows.Forms.Label()
         Me.dtpDate = New ControlsLib.BMDatePicker()
         Me.btnCancel = New ControlsLib.DJButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnSubmit = New ControlsLib.DJButton()
         Me.llClient = New ControlsLib.DJLinkLabel()
         Me.llUnit = New ControlsLib.DJLinkLabel()

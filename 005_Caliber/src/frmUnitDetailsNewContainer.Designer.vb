@@ -22,10 +22,11 @@ Partial Class frmUnitDetailsNewContainer
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmUnitDetailsNewContainer))
         Me.pnlBottom = New System.Windows.Forms.Panel()
         Me.btnCancel = New ControlsLib.DJButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.Panel1 = New System.Windows.Forms.Panel()
         Me.pnlBottom.SuspendLayout()
         CType(Me.btnCancel, System.ComponentModel.ISupportInitialize).BeginInit()

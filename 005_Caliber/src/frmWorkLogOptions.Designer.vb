@@ -22,6 +22,7 @@ Partial Class frmWorkLogOptions
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmWorkLogOptions))
         Me.btnDown = New ControlsLib.DJButton()
         Me.btnUp = New ControlsLib.DJButton()
@@ -35,7 +36,7 @@ Partial Class frmWorkLogOptions
         Me.clstClients = New ControlsLib.TGCheckedListBox()
         Me.Label4 = New System.Windows.Forms.Label()
         Me.btnNext = New ControlsLib.DJButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnCancel = New ControlsLib.DJButton()
         Me.chkUncheckAllClients = New ControlsLib.TGCheckBox()
         Me.chkCheckAllClients = New ControlsLib.TGCheckBox()

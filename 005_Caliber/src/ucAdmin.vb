@@ -54,6 +54,7 @@ Partial Public Class ucAdmin
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+		Me.components = New System.ComponentModel.Container()
 		Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ucAdmin))
 		Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip()
 		Me.mnuAddDivision = New System.Windows.Forms.ToolStripMenuItem()
@@ -65,7 +66,7 @@ Partial Public Class ucAdmin
 		Me.mnuGlobalAccess = New System.Windows.Forms.ToolStripMenuItem()
 		Me.sepDD = New System.Windows.Forms.ToolStripSeparator()
 		Me.mnuEnableDragDrop = New System.Windows.Forms.ToolStripMenuItem()
-		Me.imageList1 = New System.Windows.Forms.ImageList()
+		Me.imageList1 = New System.Windows.Forms.ImageList(Me.components)
 		Me.BackgroundWorker1 = New System.ComponentModel.BackgroundWorker()
 		Me.pnlMain2 = New DevExpress.XtraEditors.PanelControl()
 		Me.dockman = New DevExpress.XtraBars.Docking.DockManager()

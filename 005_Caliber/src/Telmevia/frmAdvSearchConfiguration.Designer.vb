@@ -25,6 +25,7 @@ Partial Class frmAdvSearchConfiguration
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmAdvSearchConfiguration))
         Me.Label1 = New System.Windows.Forms.Label()
         Me.clstTabs = New ControlsLib.TGCheckedListBox()
@@ -38,7 +39,7 @@ Partial Class frmAdvSearchConfiguration
         Me.AddSearchTextboxToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.DeleteToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.Label2 = New System.Windows.Forms.Label()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnSave = New ControlsLib.DJButton()
         Me.btnClose = New ControlsLib.DJButton()
         Me.GroupBox1.SuspendLayout()
