@@ -6,6 +6,7 @@ Partial Class frmDataMapperBillingRecord
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmDataMapperBillingRecord))
         Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
@@ -54,7 +55,7 @@ Partial Class frmDataMapperBillingRecord
         Me.mniSave = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
         Me.mniClose = New System.Windows.Forms.ToolStripMenuItem()
-        Me.imgLocks = New System.Windows.Forms.ImageList()
+        Me.imgLocks = New System.Windows.Forms.ImageList(Me.components)
         Me.Button1 = New ControlsLib.DJButton()
         Me.StatusStrip1 = New System.Windows.Forms.StatusStrip()
         Me.sbMain = New System.Windows.Forms.ToolStripStatusLabel()

@@ -22,6 +22,7 @@ Partial Class frmDataMapperChartOfAccounts
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim DataGridViewCellStyle3 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
@@ -63,7 +64,7 @@ Partial Class frmDataMapperChartOfAccounts
         Me.ndEndingRow = New ControlsLib.DJNumericUpDown()
         Me.txtProcessName = New ControlsLib.DJTextBox()
         Me.Label9 = New System.Windows.Forms.Label()
-        Me.imgLocks = New System.Windows.Forms.ImageList()
+        Me.imgLocks = New System.Windows.Forms.ImageList(Me.components)
         Me.ndIgnoreLast = New ControlsLib.DJNumericUpDown()
         Me.chkIgnoreLastRows = New ControlsLib.TGCheckBox()
         Me.Button1 = New ControlsLib.DJButton()

@@ -22,6 +22,7 @@ Partial Class frmDataMapperLockbox
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim DataGridViewCellStyle3 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
@@ -64,7 +65,7 @@ Partial Class frmDataMapperLockbox
         Me.txtProcessName = New ControlsLib.DJTextBox()
         Me.Label9 = New System.Windows.Forms.Label()
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
-        Me.imgLocks = New System.Windows.Forms.ImageList()
+        Me.imgLocks = New System.Windows.Forms.ImageList(Me.components)
         Me.ndIgnoreLast = New ControlsLib.DJNumericUpDown()
         Me.chkIgnoreLastRows = New ControlsLib.TGCheckBox()
         Me.Button1 = New ControlsLib.DJButton()
