@@ -22,6 +22,7 @@ Partial Class frmCDAccount
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Friend Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmCDAccount))
         Me.Label1 = New System.Windows.Forms.Label()
         Me.txtAccountNumber = New ControlsLib.DJTextBox()
@@ -31,7 +32,7 @@ Partial Class frmCDAccount
         Me.txtDescription = New ControlsLib.BMMultiLineTextBox()
         Me.GroupBox2 = New System.Windows.Forms.GroupBox()
         Me.btnCancel = New ControlsLib.DJButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnSave = New ControlsLib.DJButton()
         Me.Label5 = New System.Windows.Forms.Label()
         Me.GroupBox3 = New System.Windows.Forms.GroupBox()
