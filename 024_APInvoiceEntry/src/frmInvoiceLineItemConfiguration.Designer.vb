@@ -31,8 +31,9 @@ Partial Class frmInvoiceLineItemConfiguration
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmInvoiceLineItemConfiguration))
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnSaveExit = New ControlsLib.DJButton()
         Me.btnCancel = New ControlsLib.DJButton()
         Me.Label1 = New System.Windows.Forms.Label()

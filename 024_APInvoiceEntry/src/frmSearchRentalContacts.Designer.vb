@@ -32,6 +32,7 @@ Partial Class frmSearchRentalContacts
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmSearchRentalContacts))
         Me.dgSearch = New ControlsLib.BMDataGridView()
         Me.gvSearch = New DevExpress.XtraGrid.Views.Grid.GridView()
@@ -40,7 +41,7 @@ Partial Class frmSearchRentalContacts
         Me.txtSearch = New ControlsLib.DJTextBox()
         Me.Panel2 = New System.Windows.Forms.Panel()
         Me.btnSelect = New ControlsLib.DJButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnCancel = New ControlsLib.DJButton()
         CType(Me.dgSearch, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.gvSearch, System.ComponentModel.ISupportInitialize).BeginInit()

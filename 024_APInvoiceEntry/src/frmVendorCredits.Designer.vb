@@ -40,6 +40,7 @@ Partial Class frmVendorCredits
 	'Do not modify it using the code editor.
 	<System.Diagnostics.DebuggerStepThrough()> _
 	Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmVendorCredits))
@@ -63,7 +64,7 @@ Partial Class frmVendorCredits
         Me.Panel1 = New System.Windows.Forms.Panel()
         Me.tsCreditsContainer = New DevExpress.XtraBars.StandaloneBarDockControl()
         Me.btnApply = New ControlsLib.DJButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnClose = New ControlsLib.DJButton()
         Me.chkShowClosed = New ControlsLib.TGCheckBox()
         Me.rdoVendors = New System.Windows.Forms.RadioButton()
