@@ -22,9 +22,10 @@ Partial Class frmBudgetFromActuals
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmBudgetFromActuals))
         Me.btnCancel = New ControlsLib.DJButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnNext = New ControlsLib.DJButton()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.cboPeriods = New ControlsLib.BMComboBox()

@@ -23,6 +23,7 @@ Partial Public Class frmBudgeting
     Inherits DevExpress.XtraEditors.XtraForm
 
     <DebuggerStepThrough()> private sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmBudgeting))
         Me.pnlClientArea = New System.Windows.Forms.Panel()
         Me.cmbCostCenters = New ControlsLib.BMComboBox()
@@ -46,7 +47,7 @@ Partial Public Class frmBudgeting
         Me.Label7 = New System.Windows.Forms.Label()
         Me.Label6 = New System.Windows.Forms.Label()
         Me.btnClose = New ControlsLib.DJButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnSave = New ControlsLib.DJButton()
         Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip()
         Me.ClearRowToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
