@@ -22,12 +22,13 @@ Partial Class frmReason
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmReason))
         Dim SerializableAppearanceObject1 As DevExpress.Utils.SerializableAppearanceObject = New DevExpress.Utils.SerializableAppearanceObject()
         Me.lblReason = New System.Windows.Forms.Label()
         Me.txtReason = New ControlsLib.BMMultiLineTextBox()
         Me.btnCancel = New ControlsLib.DJButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnContinue = New ControlsLib.DJButton()
         Me.pnlPostingDate = New System.Windows.Forms.Panel()
         Me.Label1 = New System.Windows.Forms.Label()
