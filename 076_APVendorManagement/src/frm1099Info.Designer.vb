@@ -22,6 +22,7 @@ Partial Class frm1099Info
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frm1099Info))
         Me.cmbClients = New ControlsLib.BMComboBox()
         Me.txtAmount = New ControlsLib.DecimalTextBox()
@@ -30,7 +31,7 @@ Partial Class frm1099Info
         Me.Label2 = New System.Windows.Forms.Label()
         Me.Label3 = New System.Windows.Forms.Label()
         Me.btnSave = New ControlsLib.DJButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnClose = New ControlsLib.DJButton()
         Me.Label4 = New System.Windows.Forms.Label()
         Me.txtDescription = New ControlsLib.DJTextBox()

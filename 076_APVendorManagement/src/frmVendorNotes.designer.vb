@@ -22,13 +22,14 @@ Partial Class frmVendorNotes
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmVendorNotes))
         Dim OptionsSpelling1 As DevExpress.XtraSpellChecker.OptionsSpelling = New DevExpress.XtraSpellChecker.OptionsSpelling()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.cboCategories = New ControlsLib.BMComboBox()
-        Me.imgStars = New System.Windows.Forms.ImageList()
+        Me.imgStars = New System.Windows.Forms.ImageList(Me.components)
         Me.btnCancel = New ControlsLib.DJButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnSave = New ControlsLib.DJButton()
         Me.dpTime = New ControlsLib.DJTimePicker()
         Me.dpDate = New ControlsLib.BMDatePicker()
