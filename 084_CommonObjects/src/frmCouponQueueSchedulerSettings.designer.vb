@@ -22,9 +22,10 @@ Partial Class FrmCouponQueueSchedulerSettings
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FrmCouponQueueSchedulerSettings))
         Me.btnSave = New ControlsLib.DJButton()
-        Me.ImageList2 = New System.Windows.Forms.ImageList()
+        Me.ImageList2 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnCancel = New ControlsLib.DJButton()
         Me.lblInterval = New System.Windows.Forms.Label()
         Me.Label4 = New System.Windows.Forms.Label()

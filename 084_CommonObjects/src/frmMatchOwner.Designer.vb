@@ -22,6 +22,7 @@ Partial Class frmMatchOwner
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmMatchOwner))
         Me.Panel1 = New System.Windows.Forms.Panel()
         Me.btnDoNotProcess = New ControlsLib.DJButton()
@@ -31,7 +32,7 @@ Partial Class frmMatchOwner
         Me.btnLeft = New ControlsLib.DJButton()
         Me.btnBack = New ControlsLib.DJButton()
         Me.btnSkip = New ControlsLib.DJButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.pbMain = New System.Windows.Forms.PictureBox()
         Me.dgMain = New ControlsLib.BMDataGridView()
         Me.gvMain = New DevExpress.XtraGrid.Views.Grid.GridView()

@@ -22,11 +22,12 @@ Partial Class frmRentalMgmtFees
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmRentalMgmtFees))
         Me.rdoRentsCollected = New System.Windows.Forms.RadioButton()
         Me.rdoRentsBilled = New System.Windows.Forms.RadioButton()
         Me.rdoFixedAmount = New System.Windows.Forms.RadioButton()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnCancel = New ControlsLib.DJButton()
         Me.btnRentalPropertiesSave = New ControlsLib.DJButton()
         Me.rdoMinimum = New System.Windows.Forms.RadioButton()

@@ -22,10 +22,11 @@ Partial Class frmReportChangesAffected
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmReportChangesAffected))
         Me.clbClients = New DevExpress.XtraEditors.CheckedListBoxControl()
         Me.clbUsers = New DevExpress.XtraEditors.CheckedListBoxControl()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnSave = New ControlsLib.DJButton()
         Me.btnCancel = New ControlsLib.DJButton()
         Me.LabelControl1 = New DevExpress.XtraEditors.LabelControl()
