@@ -202,13 +202,14 @@ Public Class frmMCBBillingTypes
                 ' offers only Yes and No, only Yes goes on to the delete.
                 If MsgBox("Are you sure you wish to permanently delete this billing type? This will cause all clients billing items linked to this billing type to be deleted as well.", MsgBoxStyle.Question + vbYesNo, "Confirm") <> MsgBoxResult.No Then
 
-                    ' The flag is set on the object in Tag itself. If the save fails, that object
-                    ' keeps IsDeleted set while its row stays in the grid.
+                    ' The flag is set on the object in Tag itself. If the save fails, it is cleared
+                    ' again, since the row stays in the grid.
                     bt.IsDeleted = True
                     Dim sError As String = ""
                     ' On failure the message is shown and the row is left in place, so the grid
                     ' still shows the type.
                     If Not bt.Save(sError) Then
+                        bt.IsDeleted = False
                         MsgBox(sError, vbInformation, AlmeVo.Globals.gBrandName)
                         Exit Sub
                     Else
