@@ -369,6 +369,8 @@ Public Class frmMCBBillingRecords
                     If DirectCast(dgMain.SelectedRows(0).Tag, MCBClasses.MCBBillingRecord).Save(err) Then
                         dgMain.RemoveRow(dgMain.SelectedRows(0))
                         dgMain.ClearSelection()
+                    Else
+                        DirectCast(dgMain.SelectedRows(0).Tag, MCBClasses.MCBBillingRecord).IsDeleted = False
                     End If
                 End If
             End If
