@@ -363,6 +363,7 @@ Partial Public Class frmCouponLayout
                 curCoupon.IsDeleted = True
                 Dim saveMessage As String = ""
                 If Not curCoupon.Save(saveMessage) Then
+                    curCoupon.IsDeleted = False
                     MsgBox(saveMessage, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                     Exit Sub
                 End If
