@@ -1342,6 +1342,7 @@ Public Class frmStatementLayouts
 					cboCouponSettings.SelectedIndex = -1
 				End If
 			Else
+				curCoupon.IsDeleted = False
 				MsgBox(sSaveMessage, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
 			End If
 		End If
