@@ -326,6 +326,7 @@ Public Class frmReserveAssetManagement : Inherits ToolboxBase
                 ' Deletion is a save with IsDeleted set, not a separate delete call.
                 asst.IsDeleted = True
                 If Not asst.Save(erMsg) Then
+                    asst.IsDeleted = False
                     MsgBox(erMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                     Return
                 Else
