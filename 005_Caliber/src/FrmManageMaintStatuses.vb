@@ -86,6 +86,7 @@ Public Class FrmManageMaintStatuses
                 Case MsgBoxResult.Yes
                     ps.IsDeleted = True
                     If Not ps.Save(msg) Then
+                        ps.IsDeleted = False
                         MsgBox(msg, MsgBoxStyle.Information, gBrandName)
                     Else
                         ' The row is removed only after Save succeeds, so the grid keeps rows
