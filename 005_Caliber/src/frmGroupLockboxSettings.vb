@@ -418,6 +418,7 @@ Public Class frmGroupLockboxSettings
                     ' with no reload.
                     gKey.IsDeleted = True
                     If Not gKey.Save(erMsg) Then
+                        gKey.IsDeleted = False
                         MsgBox("Error Deleting: " & erMsg, vbInformation, AlmeVo.Globals.gBrandName)
                         Exit Sub
                     Else
