@@ -311,6 +311,7 @@ Partial Public Class frmUnitDetailsNew
                     fee.IsDeleted = True
                     Dim errorString As String = ""
                     If Not fee.Save(errorString) Then
+                        fee.IsDeleted = False
                         MsgBox(errorString, 64, gBrandName)
                         Exit Sub
                     End If
