@@ -90,6 +90,7 @@ Public Class frmArchitecturalTypes
             F.IsDeleted = True
             Dim errstr As String = ""
             If Not F.Save(errstr) Then
+                F.IsDeleted = False
                 MsgBox(errstr, MsgBoxStyle.Exclamation, gBrandName)
                 Exit Sub
             Else
