@@ -523,6 +523,7 @@ Public Class frmAssetEntry
             ' The type is only flagged as deleted and then saved, not removed outright.
             pt.IsDeleted = True
             If Not pt.Save(erMsg) Then
+                pt.IsDeleted = False
                 MsgBox(erMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                 Return
             End If
