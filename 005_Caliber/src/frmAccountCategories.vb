@@ -210,6 +210,7 @@ Public Class frmAccountCategories
                 ' does not bring the category back.
                 ac.IsDeleted = True
                 If Not ac.Save(strError) Then
+                    ac.IsDeleted = False
                     MsgBox(strError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                     Exit Sub
                 End If
