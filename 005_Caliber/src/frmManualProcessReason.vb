@@ -95,6 +95,7 @@ Public Class frmManualProcessReason
                     tp.IsDeleted = True
                     Dim sError As String = ""
                     If Not tp.Save(sError) Then
+                        tp.IsDeleted = False
                         MsgBox(sError, MsgBoxStyle.Exclamation, gBrandName)
                         Exit Sub
                     End If
