@@ -82,6 +82,7 @@ Public Class frmManageTimeTypes
                 ps.IsDeleted = True
                 Dim err As String = ""
                 If Not ps.Save(err) Then
+                    ps.IsDeleted = False
                     MsgBox(err, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
                     Exit Sub
                 End If
