@@ -178,6 +178,7 @@ Public Class frmClientCustomFields
             oCFType.IsDeleted = True
             Dim sMessage As String = ""
             If Not oCFType.Save(sMessage) Then
+                oCFType.IsDeleted = False
                 MsgBox(sMessage, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, Global.AlmeVo.Globals.gBrandName)
             Else
                 ' The row is removed only when Save succeeds.
