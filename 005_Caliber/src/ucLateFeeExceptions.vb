@@ -142,6 +142,7 @@ Public Class ucLateFeeExceptions
 
                         Dim xErr As String = ""
                         If Not LateFeeException.Save(xErr) Then
+                            LateFeeException.Deleted = False
                             MsgBox(xErr, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                             Return
                         End If
