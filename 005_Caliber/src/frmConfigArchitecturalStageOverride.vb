@@ -496,6 +496,7 @@ Public Class frmConfigArchitecturalStageOverride
             ri.IsDeleted = True
             Dim erMsg As String = ""
             If Not ri.Save(erMsg) Then
+                ri.IsDeleted = False
                 MsgBox(erMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                 Exit Sub
             Else
