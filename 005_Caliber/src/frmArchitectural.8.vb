@@ -246,6 +246,7 @@ Partial Public Class frmArchitectural
                     Dim strError As String = ""
                     anArcAction.IsDeleted = True
                     If Not anArcAction.Save(strError) Then
+                        anArcAction.IsDeleted = False
                         MsgBox(strError, MsgBoxStyle.Exclamation, Globals.gBrandName)
                     Else
                         ' The grid and mArcItem.StandardActions are both updated here so the
