@@ -276,6 +276,7 @@ Partial Public Class frmDelinquency
                     ' storage.
                     curAction.IsDeleted = True
                     If curAction.Save(sMsg, DT) = False Then
+                        curAction.IsDeleted = False
                         MsgBox(sMsg, MsgBoxStyle.Exclamation, gBrandName)
                         Exit Sub
                     Else
