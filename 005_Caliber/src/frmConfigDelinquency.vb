@@ -361,6 +361,7 @@ Public Class frmConfigDelinquency
             If Not mDelProcOverride Is Nothing Then
                 mDelProcOverride.IsDeleted = True
                 If mDelProcOverride.Save(errMsg) = False Then
+                    mDelProcOverride.IsDeleted = False
                     MsgBox(errMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                     Exit Sub
 
