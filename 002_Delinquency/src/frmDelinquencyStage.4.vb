@@ -477,6 +477,7 @@ Partial Public Class frmDelinquencyStage
       ' not restore it.
       df.IsDeleted = True
       If df.Save(lError) = False Then
+        df.IsDeleted = False
         MsgBox(lError, MsgBoxStyle.Exclamation, gBrandName)
         Exit Sub
       Else
