@@ -75,6 +75,7 @@ Public Class frmConfigureDelinquencyFeeTypes
 
             Dim sError As String = ""
             If Not obj.Save(sError) Then
+                obj.IsDeleted = False
                 MsgBox(sError, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
             Else
                 lstFeeTypes.Items.Remove(obj)
