@@ -99,7 +99,10 @@ namespace UtilityForms
             if (cf.Save(ref err))
                 LoadOutputs();
             else
+            {
+                cf.IsDeleted = false;
                 MessageBox.Show(err, Text, MessageBoxButtons.OK, MessageBoxIcon.Error);
+            }
         }
     }
 }
