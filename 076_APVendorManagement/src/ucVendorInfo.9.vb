@@ -223,6 +223,7 @@ Partial Public Class ucVendorInfo
                 v10.IsDeleted = True
 
                 If Not v10.Save(ErrString) Then
+                    v10.IsDeleted = False
                     MsgBox(ErrString, vbExclamation, AlmeVo.Globals.gBrandName)
                     Exit Sub
                 Else
