@@ -203,6 +203,7 @@ namespace APForms.Forms
                     string erMsg = "";
                     if (!new APFunctions.SaveFunctionsBusiness(_AppConn).SaveAPProcess(process, ref iNewUserID, ref erMsg))
                     {
+                        process.IsDeleted = false;
                         DevExpress.XtraEditors.XtraMessageBox.Show(erMsg, "Error", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error);
                         return;
                     }
