@@ -62,6 +62,7 @@ Public Class frmAlternateStatuses
             oStatusToDelete.IsDeleted = True
             Dim sResp As String = ""
             If (Not oStatusToDelete.Save(sResp)) Then
+               oStatusToDelete.IsDeleted = False
                MsgBox(sResp, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
             Else
                Me.lstStatuses.Items.Remove(oStatusToDelete)
