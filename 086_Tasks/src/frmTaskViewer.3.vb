@@ -354,6 +354,7 @@ Partial Public Class frmTaskViewer
                         ' drops the task from view.
                         t.IsDeleted = True
                         If Not t.Save(erMsg) Then
+                            t.IsDeleted = False
                             Return False
                         End If
                     End If
