@@ -126,7 +126,7 @@ Public Class frmTaskTypeList
                     ' The confirmation warns that daily tasks using this type go with it.
                     If MessageBox.Show("Any Daily Tasks currently using this Task Type will also be deleted. Do you wish to proceed?", "Delete Task Type", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
                         iType.IsDeleted = True
-                        If iType.Save(erMsg) = False Then Return False
+                        If iType.Save(erMsg) = False Then iType.IsDeleted = False : Return False
 
                         If LoadTaskTypes(erMsg) = False Then Return False
                     End If
