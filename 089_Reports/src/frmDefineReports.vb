@@ -136,6 +136,7 @@ Public Class frmDefineReports
                 urd.IsDeleted = True
                 Dim erMsg As String = ""
                 If Not urd.Save(erMsg) Then
+                    urd.IsDeleted = False
                     MsgBox(erMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
                 Else
                     ' After a delete the row is removed locally, and the list is not reloaded.
