@@ -109,9 +109,9 @@ Public Class frmEditDocument
       If ofd.ShowDialog = DialogResult.OK Then
          If System.IO.File.Exists(ofd.FileName) Then
             curDoc.DocPath = ofd.FileName
-            ' The extension is the text after the last dot, so "Lease.v2.pdf" gives "pdf"; with no
-            ' dot, LastIndexOf returns -1 and the whole path is used.
-            curDoc.Extension = curDoc.DocPath.Substring(curDoc.DocPath.LastIndexOf(".") + 1)
+            ' The extension is the text after the last dot of the file name, so "Lease.v2.pdf" gives
+            ' "pdf"; with no dot it is empty.
+            curDoc.Extension = System.IO.Path.GetExtension(curDoc.DocPath).TrimStart("."c)
             ' Runs the Save handler first so the title and portal flag on screen are copied onto
             ' curDoc before it is uploaded.
             btnSave.PerformClick()
