@@ -351,7 +351,7 @@ Partial Public Class frmCaliberWebMaster
                             D.DocPath = strpath
                             ' The extension is everything after the last dot, so
                             ' "report.final.pdf" gives "pdf".
-                            D.Extension = strpath.Substring(strpath.LastIndexOf(".") + 1)
+                            D.Extension = System.IO.Path.GetExtension(strpath).TrimStart("."c)
                             D.ItemID = newWebDocID
                             D.ItemType = Enums.ObjectTypes.Web_Document
 
