@@ -91,9 +91,8 @@ Partial Public Class frmEmailAlert
                                         d.DocTitle = "Attachment"
                                         d.DocPath = strPath
                                         ' Takes the text after the last dot, e.g. "report.pdf"
-                                        ' gives "pdf". With no dot, LastIndexOf returns -1 and the
-                                        ' whole path is used.
-                                        d.Extension = strPath.Substring(strPath.LastIndexOf(".") + 1)
+                                        ' gives "pdf". With no dot it is empty.
+                                        d.Extension = System.IO.Path.GetExtension(strPath).TrimStart("."c)
                                         d.State = Enums.ObjectStates.Insert
                                         n.Documents.Add(d)
                                     Next
