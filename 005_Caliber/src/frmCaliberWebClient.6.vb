@@ -246,8 +246,8 @@ Partial Public Class frmCaliberWebClient
             If ofd1.ShowDialog = Windows.Forms.DialogResult.OK Then
                 doc.DocPath = ofd1.FileName
                 ' The extension is the text after the last dot, so "report.v2.pdf" gives "pdf".
-                ' With no dot, LastIndexOf is -1 and the whole name is used.
-                doc.Extension = ofd1.FileName.Substring(ofd1.FileName.LastIndexOf(".") + 1)
+                ' With no dot it is empty.
+                doc.Extension = System.IO.Path.GetExtension(ofd1.FileName).TrimStart("."c)
                 doc.State = AlmeVo.Enums.ObjectStates.Changed
                 ' Any bytes held from the old file are cleared before the new file is uploaded.
                 doc.Bin = Nothing
