@@ -338,8 +338,8 @@ Partial Public Class frmCaliberWebMaster
             If ofd1.ShowDialog = Windows.Forms.DialogResult.OK Then
                 doc.DocPath = ofd1.FileName
                 ' The extension is the text after the last dot: "report.v2.pdf" gives "pdf". A
-                ' name with no dot yields the whole file name.
-                doc.Extension = ofd1.FileName.Substring(ofd1.FileName.LastIndexOf(".") + 1)
+                ' name with no dot yields an empty extension.
+                doc.Extension = System.IO.Path.GetExtension(ofd1.FileName).TrimStart("."c)
                 doc.State = AlmeVo.Enums.ObjectStates.Edited
                 doc.Bin = Nothing
                 ' The grid row's DocType and DocSize are refreshed only when the upload reports
