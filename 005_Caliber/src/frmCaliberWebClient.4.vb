@@ -205,9 +205,9 @@ Partial Public Class frmCaliberWebClient
                                 cDoc.DocTitle = sTitle
                                 cDoc.DocPath = FileName
 
-                                ' This takes the text after the last dot. A path with no dot
-                                ' yields the whole path.
-                                cDoc.Extension = FileName.Substring(FileName.LastIndexOf(".") + 1)
+                                ' This takes the text after the last dot of the file name. A
+                                ' name with no dot yields an empty extension.
+                                cDoc.Extension = System.IO.Path.GetExtension(FileName).TrimStart("."c)
 
                                 cDoc.ItemID = iWebDocID
                                 cDoc.ItemType = AlmeVo.Enums.ObjectTypes.WebDocs
