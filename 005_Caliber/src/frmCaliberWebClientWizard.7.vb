@@ -147,8 +147,8 @@ Partial Public Class frmCaliberWebClientWizard
                             d.DocTitle = s
                             d.DocPath = f
                             ' This takes the text after the last dot, so report.v2.pdf gives pdf.
-                            ' A path with no dot gives the whole path.
-                            d.Extension = f.Substring(f.LastIndexOf(".") + 1)
+                            ' A file name with no dot gives an empty extension.
+                            d.Extension = System.IO.Path.GetExtension(f).TrimStart("."c)
                             d.ItemID = iWebDocId
                             d.ItemType = Enums.ObjectTypes.CaliberWebClientDocuments
                             d.State = Enums.ObjectStates.New
