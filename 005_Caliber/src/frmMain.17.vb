@@ -250,7 +250,7 @@ Partial Public Class frmMain
                 d.AddedBy = gUsr.FirstName & " " & gUsr.LastName
                 d.DocTitle = omo.Filename
                 d.DocPath = vDocPath
-                d.Extension = omo.Filename.Substring(omo.Filename.LastIndexOf(".") + 1)
+                d.Extension = System.IO.Path.GetExtension(omo.Filename).TrimStart("."c)
                 d.State = Enums.ObjectStates.Unchanged_Object
                 d.ItemID = vRefID
                 d.ItemType = vType
