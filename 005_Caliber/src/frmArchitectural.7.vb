@@ -113,10 +113,9 @@ Partial Public Class frmArchitectural
 
                             d.DocTitle = sTitle
                             d.DocPath = file
-                            ' The extension is the text after the last dot. Example:
-                            ' "C:\x\plan.v2.pdf" gives "pdf". With no dot, LastIndexOf returns -1
-                            ' and the whole path becomes the extension.
-                            d.Extension = file.Substring(file.LastIndexOf(".") + 1)
+                            ' The extension is the text after the last dot of the file name.
+                            ' Example: "C:\x\plan.v2.pdf" gives "pdf". With no dot it is empty.
+                            d.Extension = System.IO.Path.GetExtension(file).TrimStart("."c)
                             d.ItemID = mArcItem.ID
                             d.ItemType = ObjectTypes.tblArchitectural
                             d.State = ObjectStates.New
