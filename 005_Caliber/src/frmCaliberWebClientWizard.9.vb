@@ -71,8 +71,8 @@ Partial Public Class frmCaliberWebClientWizard
             If ofd1.ShowDialog = DialogResult.OK Then
                 doc.DocPath = ofd1.FileName
                 ' The extension is the text after the last dot. For example, "minutes.v2.pdf"
-                ' gives "pdf". A name with no dot gives the whole file name.
-                doc.Extension = ofd1.FileName.Substring(ofd1.FileName.LastIndexOf(".") + 1)
+                ' gives "pdf". A name with no dot gives an empty extension.
+                doc.Extension = System.IO.Path.GetExtension(ofd1.FileName).TrimStart("."c)
                 doc.State = ObjectStates.Changed
                 doc.Bin = Nothing
                 If doc.UploadFile(New CaliberData.ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), ofd1.FileName, sMsg, True) Then
