@@ -630,7 +630,7 @@ Public Class frmImportInvoices
                                                             doc.AddedBy = SharedObjects.Globals.gUsr.FirstName & " " & SharedObjects.Globals.gUsr.LastName
                                                             doc.DocTitle = "Vendor Invoice"
                                                             doc.DocPath = tempPath & "temp\" + fileName
-                                                            doc.Extension = fileName.Substring(fileName.LastIndexOf(".") + 1)
+                                                            doc.Extension = System.IO.Path.GetExtension(fileName).TrimStart("."c)
                                                             doc.ItemID = inv.InvoiceID
                                                             doc.ItemType = AlmeVo.Enums.ObjectTypes.PayableInvoice
                                                             doc.LoadBin(tempPath & "temp\" + fileName, err)
