@@ -684,6 +684,7 @@ Public Class frmAccountDocuments
                                     ub = New System.IO.FileStream(strDocTmp, IO.FileMode.Create)
                                     strDoc = strDocTmp
                                 Catch ex As System.IO.IOException
+                                    If Not strDoc.EndsWith("_tmp." & dr.Extension) Then strDoc = strDoc.Insert(strDoc.LastIndexOf("."), "_tmp")
                                     strDocTmp = strDoc.Replace("_tmp." & dr.Extension, "(" & iCtr.ToString & ")_tmp." & dr.Extension)
                                     iCtr += 1
                                 End Try
