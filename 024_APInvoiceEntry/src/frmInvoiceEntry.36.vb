@@ -401,8 +401,8 @@ Partial Public Class frmInvoiceEntry
                         Dim browserFilePath As String = sSaveTo
                         Dim browserFileEx As Integer = 1
 
-                        ' On an IOException another name is tried, always derived from the same
-                        ' sSaveTo. For Doc_42_tmp.pdf the attempts are Doc_42(1)_tmp.pdf, then
+                        ' On an IOException another name is tried, derived from sSaveTo with the
+                        ' _tmp suffix added if it lacks it. For Doc_42_tmp.pdf the attempts are Doc_42(1)_tmp.pdf, then
                         ' Doc_42(2)_tmp.pdf, and so on. sSaveTo takes the name that finally
                         ' opened.
                         While browserStream Is Nothing
@@ -410,6 +410,7 @@ Partial Public Class frmInvoiceEntry
                                 browserStream = New IO.FileStream(browserFilePath, IO.FileMode.Create)
                                 sSaveTo = browserFilePath
                             Catch ioEx As IO.IOException
+                                If Not sSaveTo.EndsWith("_tmp." & tmpDoc.Extension) Then sSaveTo = sSaveTo.Insert(sSaveTo.LastIndexOf("."), "_tmp")
                                 browserFilePath = sSaveTo.Replace("_tmp." & tmpDoc.Extension, "(" & browserFileEx.ToString() & ")_tmp." & tmpDoc.Extension)
                                 browserFileEx += 1
                             End Try
