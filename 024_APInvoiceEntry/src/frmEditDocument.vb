@@ -32,9 +32,9 @@ Public Class frmEditDocument
         If System.IO.File.Exists(ofd.FileName) = False Then Exit Sub
 
         curDoc.DocPath = ofd.FileName
-        ' Takes the text after the last dot, e.g. "scan.v2.pdf" gives "pdf". With no dot the whole
-        ' path becomes the extension.
-        curDoc.Extension = curDoc.DocPath.Substring(curDoc.DocPath.LastIndexOf(".") + 1)
+        ' Takes the text after the last dot of the file name, e.g. "scan.v2.pdf" gives "pdf". With
+        ' no dot the extension is empty.
+        curDoc.Extension = System.IO.Path.GetExtension(curDoc.DocPath).TrimStart("."c)
         ' Runs the save handler first so the new path and extension are stored. A successful save
         ' sets DialogResult to OK, so a modal dialog closes after this handler whatever the upload
         ' result.
