@@ -33,8 +33,8 @@ Public Class frmEditDocument
         If ofd.ShowDialog = Windows.Forms.DialogResult.OK Then
             If IO.File.Exists(ofd.FileName) Then
                 curDoc.DocPath = ofd.FileName
-                ' report.v2.docx gives docx; with no dot the whole path is taken.
-                curDoc.Extension = curDoc.DocPath.Substring(curDoc.DocPath.LastIndexOf(".") + 1)
+                ' report.v2.docx gives docx; with no dot in the file name it is empty.
+                curDoc.Extension = IO.Path.GetExtension(curDoc.DocPath).TrimStart("."c)
                 ' Copies the typed title into curDoc before uploading and sets DialogResult to OK.
                 btnSave.PerformClick()
                 upload = curDoc.UploadFile(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr), ofd.FileName, err, True)
