@@ -714,8 +714,7 @@ namespace CommonClasses
         }
 
         /// <summary>
-        /// The file name must contain a dot; otherwise building the temp name throws before the
-        /// try. The existing ID is used, so the row must already exist.
+        /// The existing ID is used, so the row must already exist.
         /// </summary>
         public bool UploadFile(ConnectionParameters cp, string file, ref string eMsg, bool bForce = false)
         {
@@ -724,7 +723,7 @@ namespace CommonClasses
             UserRefID = cp.User.RefID;
 
             // For example, "C:\docs\a.pdf" gives "C:\docs\a_tmp.pdf", next to the source file.
-            string tmpFileLoc = file.Substring(0, file.LastIndexOf(".")) + "_tmp" + file.Substring(file.LastIndexOf("."));
+            string tmpFileLoc = Path.ChangeExtension(file, null) + "_tmp" + Path.GetExtension(file);
 
             try
             {
