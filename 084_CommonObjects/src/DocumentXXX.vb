@@ -632,9 +632,8 @@ Imports System.Data.OleDb
             Return False
         End If
 
-        ' For example, "C:\a\b.pdf" becomes "C:\a\b_tmp.pdf". The path must contain a "." or
-        ' Substring throws here, before the Try.
-        Dim fChangeName As String = file.Substring(0, file.LastIndexOf(".")) & "_tmp" & file.Substring(file.LastIndexOf("."))
+        ' For example, "C:\a\b.pdf" becomes "C:\a\b_tmp.pdf".
+        Dim fChangeName As String = System.IO.Path.ChangeExtension(file, Nothing) & "_tmp" & System.IO.Path.GetExtension(file)
         Try
             Dim fStream As System.IO.FileStream = Nothing
             ' The file is only reread when no bytes are loaded yet, or when bForce is set.
