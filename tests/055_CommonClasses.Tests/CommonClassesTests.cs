@@ -94,6 +94,25 @@ namespace CommonClasses.Tests
         {
             Assert.Equal(type, new Document { Extension = ext }.GetDocType());
         }
+
+        // No database answers here: the file is read, and the failed store is reported.
+        [Fact]
+        public void UploadFile_ReadsAFileWhoseNameHasNoDot()
+        {
+            if (!LoggingService.LogService.IsInitialized) LoggingService.LogService.InitSerilog("tests", k => null);
+            var cp = new ConnectionParameters("Provider=SQLOLEDB;Server=nodb.invalid;Database=x", "", ConnectionTypes.DirectOnly, new SharedObjects.Usr { RefID = 3 });
+            string path = Path.Combine(Path.GetTempPath(), "README" + Guid.NewGuid().ToString("N"));
+            try
+            {
+                File.WriteAllBytes(path, new byte[] { 1, 2, 3 });
+                var d = new Document { ID = 7 };
+                string eMsg = "";
+
+                Assert.False(d.UploadFile(cp, path, ref eMsg, true));
+                Assert.Equal(new byte[] { 1, 2, 3 }, d.Bin);
+            }
+            finally { File.Delete(path); }
+        }
     }
 
     public class AttachmentHelperTests
