@@ -337,7 +337,7 @@ Public Class BalanceSheetAlternate
     End Sub
 
     ''' <summary>
-    ''' This returns Nothing instead of throwing if a column is missing or cannot be read.
+    ''' A column that is missing or cannot be read throws, and the error is passed on to the caller.
     ''' </summary>
     Private Function CreateChildAccount(ByVal dr As DataRow, _
                                         ByVal TotalBalance As Decimal, _
@@ -355,7 +355,7 @@ Public Class BalanceSheetAlternate
             Return Acct
 
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
     End Function
