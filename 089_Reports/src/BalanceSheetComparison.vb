@@ -472,8 +472,8 @@ Public Class BalanceSheetComparison
 	End Sub
 
 	''' <summary>
-	''' Builds one report row from a balance row with the combined balances passed in. It
-	''' returns Nothing if reading the row fails.
+	''' Builds one report row from a balance row with the combined balances passed in. A failure
+	''' to read the row is passed on to the caller.
 	''' </summary>
 	Private Function CreateChildAccount(ByVal dr As DataRow, ByVal TotalBalance As Decimal, ByVal PriorTotalBalance As Decimal, ByVal bShowAccountNumber As Boolean) As ReportAccount
 		Try
@@ -488,7 +488,7 @@ Public Class BalanceSheetComparison
 			Return ra
 
 		Catch ex As Exception
-			Return Nothing
+			Throw
 		End Try
 	End Function
 
