@@ -374,7 +374,7 @@ Public Class BalanceSheetReport
 
       Return r
     Catch ex As Exception
-      Return Nothing
+      Throw
     End Try
   End Function
 
