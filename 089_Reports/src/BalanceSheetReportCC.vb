@@ -480,7 +480,7 @@ Inherits ReportBase
     End Function
     ''' <summary>
     ''' Builds one report line. totBalance is the combined RE and YTD amount. Any exception while
-    ''' reading the row returns Nothing.
+    ''' reading the row is passed on to the caller.
     ''' </summary>
     Private Function CreateCCChildAccount(ByVal dr As DataRow, ByVal totBalance As Decimal, ByVal bShowAccountNumber As Boolean) As CCAccount
         Try
@@ -493,7 +493,7 @@ Inherits ReportBase
             newAccount.Total = totBalance
             Return newAccount
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
