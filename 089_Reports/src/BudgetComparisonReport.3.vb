@@ -58,8 +58,7 @@ Partial Public Class BudgetComparisonReport
             Next
             Return act
         Catch ex As Exception
-            ' Any failure returns Nothing, so callers must handle Nothing.
-            Return Nothing
+            Throw
         End Try
     End Function
 
@@ -91,7 +90,7 @@ Partial Public Class BudgetComparisonReport
 
             Return act
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
