@@ -48,9 +48,7 @@ Partial Public Class BudgetComparisonReportAltSort
             Next
             Return tmpReportAccount
         Catch ex As Exception
-            ' Any failure, such as a missing table, yields Nothing, so callers must check the
-            ' result.
-            Return Nothing
+            Throw
         End Try
     End Function
     Private Function CreateYTDChildAccount(ByVal dr As DataRow, ByVal totBalance As Decimal, ByVal budgetedBal As Decimal, ByVal YTDBudgetedBal As Integer, ByVal bShowAccountNumber As Boolean) As Common_Objects.ReportAccount
@@ -68,7 +66,7 @@ Partial Public Class BudgetComparisonReportAltSort
             Next
             Return tmpReportAccount
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
