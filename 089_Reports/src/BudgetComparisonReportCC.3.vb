@@ -78,8 +78,7 @@ Partial Public Class BudgetComparisonReportCC
 			Return ra
 
 		Catch ex As Exception
-			' Any failure returns Nothing, so callers must check for it before using the row.
-			Return Nothing
+			Throw
 		End Try
 
 	End Function
@@ -107,7 +106,7 @@ Partial Public Class BudgetComparisonReportCC
 			Return ra
 
 		Catch ex As Exception
-			Return Nothing
+			Throw
 		End Try
 
 	End Function
