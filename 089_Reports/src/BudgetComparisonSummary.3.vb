@@ -57,9 +57,7 @@ Partial Public Class BudgetComparisonSummary
             Next
             Return ra
         Catch ex As Exception
-            ' Any failure yields Nothing rather than a partial account, so callers must check for
-            ' it.
-            Return Nothing
+            Throw
         End Try
     End Function
 
@@ -83,7 +81,7 @@ Partial Public Class BudgetComparisonSummary
 
             Return ra
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
