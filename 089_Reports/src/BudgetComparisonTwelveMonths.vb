@@ -543,7 +543,7 @@ AddBudget:
 
     ''' <summary>
     ''' Builds an account with a single period entry for PeriodIndex, holding both the actual and
-    ''' the budget figure. Returns Nothing if reading the row throws.
+    ''' the budget figure. A failure to read the row is passed on to the caller.
     ''' </summary>
     Private Function CreateCCChildAccount(ByVal dr As DataRow, ByVal TotBalance As Decimal, ByVal YTDTotBalance As Decimal, ByVal BudgetAmount As Decimal, ByVal bShowAccountNumber As Boolean, ByVal PeriodIndex As Decimal) As BudgetCompAccount
         Try
@@ -564,8 +564,8 @@ AddBudget:
             Return CA
 
         Catch ex As Exception
+            Throw
         End Try
-        Return Nothing
 
     End Function
     ''' <summary>
@@ -583,8 +583,8 @@ AddBudget:
             Return CA
 
         Catch ex As Exception
+            Throw
         End Try
-        Return Nothing
 
     End Function
 
