@@ -390,7 +390,7 @@ Public Class IncomeStatement
 			Return DP
 
 		Catch ex As Exception
-			Return Nothing
+			Throw
 		End Try
 	End Function
 	''' <summary>
@@ -407,7 +407,7 @@ Public Class IncomeStatement
 			Return DP
 
 		Catch ex As Exception
-			Return Nothing
+			Throw
 		End Try
 	End Function
 
