@@ -519,8 +519,7 @@ Public Class IncomeStatementComparisonCombinedReport
 
             Return iReportAccount
         Catch ex As Exception
-            ' Any error yields Nothing instead of an account.
-            Return Nothing
+            Throw
         End Try
     End Function
     ''' <summary>
@@ -553,7 +552,7 @@ Public Class IncomeStatementComparisonCombinedReport
 
             Return iReportAccount
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
