@@ -646,8 +646,7 @@ Public Class IncomeStatementComparisonReport
 
       Return curAccount
     Catch ex As Exception
-      ' Any failure returns Nothing without setting an error message.
-      Return Nothing
+      Throw
     End Try
   End Function
 
@@ -674,7 +673,7 @@ Public Class IncomeStatementComparisonReport
 
       Return curAccount
     Catch ex As Exception
-      Return Nothing
+      Throw
     End Try
   End Function
 
