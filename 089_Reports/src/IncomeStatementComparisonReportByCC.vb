@@ -631,8 +631,7 @@ Public Class IncomeStatementComparisonReportByCC
             Next
             Return raObj
         Catch ex As Exception
-            ' Any exception yields Nothing, which the caller adds to ChildAccounts as is.
-            Return Nothing
+            Throw
         End Try
 
 
@@ -671,7 +670,7 @@ Public Class IncomeStatementComparisonReportByCC
 
             Return raObj
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
 
