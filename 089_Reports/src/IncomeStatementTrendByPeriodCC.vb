@@ -493,7 +493,7 @@ Public Class IncomeStatementTrendByPeriodCC
 
     ''' <summary>
     ''' The account starts with this month as its first period amount. Total also holds that
-    ''' first month's balance. The method returns Nothing if building fails.
+    ''' first month's balance. A failure while building is passed on to the caller.
     ''' </summary>
     Private Function CreateCCChildAccount(ByVal dr As DataRow, ByVal TotBalance As Decimal, ByVal YTDTotBalance As Decimal, ByVal bShowAccountNumber As Boolean, ByVal PeriodIndex As Decimal) As CCAccount
         Try
@@ -510,7 +510,7 @@ Public Class IncomeStatementTrendByPeriodCC
             retAcct.PeriodAmounts.Add(CCPeriodAmt)
             Return retAcct
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
@@ -527,7 +527,7 @@ Public Class IncomeStatementTrendByPeriodCC
             retAcct.YTDTotal = totBalance
             Return retAcct
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
