@@ -502,8 +502,8 @@ Public Class IncomeStatementTrendbyCC
         End Try
     End Function
     ''' <summary>
-    ''' Builds an account from a top-level balance row with its first period amount. Returns Nothing
-    ''' if reading any field throws.
+    ''' Builds an account from a top-level balance row with its first period amount. A failure to
+    ''' read any field is passed on to the caller.
     ''' </summary>
     Private Function CreateCCChildAccount(ByVal dr As DataRow, ByVal TotBalance As Decimal, ByVal YTDTotBalance As Decimal, ByVal bShowAccountNumber As Boolean, ByVal PeriodIndex As Decimal) As CCAccount
         Try
@@ -524,12 +524,12 @@ Public Class IncomeStatementTrendbyCC
 
             Return ca
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
     ''' <summary>
-    ''' Builds a YTD-only account with no period amounts. Returns Nothing if reading any field
-    ''' throws.
+    ''' Builds a YTD-only account with no period amounts. A failure to read any field is
+    ''' passed on to the caller.
     ''' </summary>
     Private Function CreateYTDCCChildAccount(ByVal dr As DataRow, ByVal totBalance As Decimal, ByVal bShowAccountNumber As Boolean) As CCAccount
         Try
@@ -541,7 +541,7 @@ Public Class IncomeStatementTrendbyCC
                 .YTDTotal = totBalance
             }
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
