@@ -427,8 +427,8 @@ Public Class IncomeStatementYearlyComparison
 
     ''' <summary>
     ''' Creates an account with one zero slot per date range; ParseOutData fills in the year values
-    ''' afterwards. The budget is the sum of every budget row for the account. Any exception returns
-    ''' Nothing.
+    ''' afterwards. The budget is the sum of every budget row for the account. Any exception is
+    ''' passed on to the caller.
     ''' </summary>
     Private Function CreateChildAccount(ByVal dr As DataRow, _
                   ByVal TotBalance As Decimal) As Common_Objects.IncomeComparisonAccount
@@ -450,7 +450,7 @@ Public Class IncomeStatementYearlyComparison
 
             Return tmpParentAccount
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
