@@ -392,7 +392,7 @@ Public Class IncomeStatementYearlyComparisonSummary
     End Function
 
     ''' <summary>
-    ''' Returns Nothing if any step throws.
+    ''' Any exception is passed on to the caller.
     ''' </summary>
     Private Function CreateChildAccount(ByVal dr As DataRow, ByVal TotBalance As Decimal) As IncomeComparisonAccount
         Try
@@ -416,7 +416,7 @@ Public Class IncomeStatementYearlyComparisonSummary
 
             Return ca
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
     Private Function CreateYTDChildAccount(ByVal dr As DataRow, ByVal totBalance As Decimal, ByVal budgetedBal As Decimal, ByVal YTDBudgetedBal As Integer, ByVal bShowAccountNumber As Boolean) As IncomeComparisonAccount
