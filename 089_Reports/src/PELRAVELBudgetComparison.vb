@@ -441,8 +441,8 @@ Public Class PELRAVELBudgetComparison
 
        ''' <summary>
        ''' Builds an account with a single period entry for PeriodIndex. Total holds the month's
-       ''' actual, BudgetTotal the month's budget, and YTDTotal the ytd amount. On any failure it
-       ''' returns Nothing.
+       ''' actual, BudgetTotal the month's budget, and YTDTotal the ytd amount. Any failure is passed
+       ''' on to the caller.
        ''' </summary>
        Private Function CreateCCChildAccount(ByVal dr As DataRow, ByVal TotBalance As Decimal, ByVal YTDTotBalance As Decimal, ByVal BudgetAmount As Decimal, _
                                              ByVal bShowAccountNumber As Boolean, ByVal PeriodIndex As Decimal) As PELRAVELAccount
@@ -465,7 +465,7 @@ Public Class PELRAVELBudgetComparison
 
                Return child
            Catch ex As Exception
-               Return Nothing
+               Throw
            End Try
 
        End Function
@@ -486,7 +486,7 @@ Public Class PELRAVELBudgetComparison
 
                Return child
            Catch ex As Exception
-               Return Nothing
+               Throw
            End Try
        End Function
 
