@@ -298,8 +298,8 @@ Public Class IncomeStatementGrouped
         Return True
     End Function
     ''' <summary>
-    ''' Builds an account entry carrying both period and YTD totals. It returns Nothing if reading
-    ''' any field from the row throws.
+    ''' Builds an account entry carrying both period and YTD totals. A failure to read any field
+    ''' from the row is passed on to the caller.
     ''' </summary>
     Private Function CreateCCChildAccount(ByVal dr As DataRow, TotBalance As Decimal, YTDTotBalance As Decimal, bShowAccountNumber As Boolean) As CCAccount
         Dim cca As CCAccount
@@ -313,15 +313,14 @@ Public Class IncomeStatementGrouped
             cca.Total = TotBalance
             cca.YTDTotal = YTDTotBalance
         Catch e As Exception
-
-            cca = Nothing
+            Throw
         End Try
 
         Return cca
     End Function
     ''' <summary>
-    ''' Builds an account entry for an account with only a YTD balance. It returns Nothing if
-    ''' reading any field from the row throws.
+    ''' Builds an account entry for an account with only a YTD balance. A failure to read
+    ''' any field from the row is passed on to the caller.
     ''' </summary>
     Private Function CreateYTDCCChildAccount(ByVal dr As DataRow, totBalance As Decimal, bShowAccountNumber As Boolean) As CCAccount
         Dim cca As CCAccount
@@ -334,8 +333,7 @@ Public Class IncomeStatementGrouped
             cca.CostCenterID = 0
             cca.YTDTotal = totBalance
         Catch e As Exception
-
-            cca = Nothing
+            Throw
         End Try
 
         Return cca
