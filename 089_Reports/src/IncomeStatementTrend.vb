@@ -312,8 +312,8 @@ Public Class IncomeStatementTrend
         Return True
     End Function
     ''' <summary>
-    ''' Builds an account with its first period entry and YTD total. Any exception yields
-    ''' Nothing instead of propagating.
+    ''' Builds an account with its first period entry and YTD total. Any exception is passed
+    ''' on to the caller.
     ''' </summary>
     Private Function CreateCCChildAccount(ByVal dr As DataRow, ByVal TotBalance As Decimal, ByVal YTDTotBalance As Decimal, ByVal bShowAccountNumber As Boolean, ByVal PeriodIndex As Decimal) As CCAccount
         Dim res As CCAccount
@@ -335,10 +335,8 @@ Public Class IncomeStatementTrend
 
             Return res
         Catch ex As Exception
-            res = Nothing
+            Throw
         End Try
-
-        Return res
     End Function
 
     ''' <summary>
@@ -358,10 +356,8 @@ Public Class IncomeStatementTrend
 
             Return res
         Catch ex As Exception
-            res = Nothing
+            Throw
         End Try
-
-        Return res
     End Function
     Public Overrides Function RunHTMLReport(ByRef erMsg As String) As Boolean
         Const NAME_OF_THIS_METHOD As String = "RunHTMLReport"
