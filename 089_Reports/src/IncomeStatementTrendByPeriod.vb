@@ -321,7 +321,7 @@ Public Class IncomeStatementTrendByPeriod
     ''' <summary>
     ''' Creates the account when it first appears, carrying that period's amount in both Total and
     ''' its period list, plus the YTD balance. PeriodIndex arrives as a Decimal and is converted
-    ''' with CInt. Returns Nothing if any step throws.
+    ''' with CInt. Any exception is passed on to the caller.
     ''' </summary>
     Private Function CreateCCChildAccount(ByVal dr As DataRow, ByVal TotBalance As Decimal, ByVal YTDTotBalance As Decimal, ByVal bShowAccountNumber As Boolean, ByVal PeriodIndex As Decimal) As CCAccount
         Dim CCA As CCAccount = Nothing
@@ -341,13 +341,13 @@ Public Class IncomeStatementTrendByPeriod
 
 
         Catch ex As Exception
-            CCA = Nothing
+            Throw
         End Try
         Return CCA
     End Function
     ''' <summary>
     ''' Creates an account with YTD activity only. No period amounts are added and Total keeps its
-    ''' default. Returns Nothing on failure.
+    ''' default. Any exception is passed on to the caller.
     ''' </summary>
     Private Function CreateYTDCCChildAccount(ByVal dr As DataRow, ByVal totBalance As Decimal, ByVal bShowAccountNumber As Boolean) As CCAccount
         Dim CCA As CCAccount = Nothing
@@ -359,7 +359,7 @@ Public Class IncomeStatementTrendByPeriod
             CCA.CostCenterID = 0
             CCA.YTDTotal = totBalance
         Catch ex As Exception
-            CCA = Nothing
+            Throw
         End Try
         Return CCA
     End Function
