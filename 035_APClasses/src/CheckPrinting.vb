@@ -1600,11 +1600,12 @@ Public Class CheckPrinting
         Dim sw = Stopwatch.StartNew()
 
         Try
-            Dim r As String = ConvertCurrencyToEnglish(Math.Round(amt, 2, MidpointRounding.AwayFromZero))
+            Dim rounded As Decimal = Math.Round(amt, 2, MidpointRounding.AwayFromZero)
+            Dim r As String = ConvertCurrencyToEnglish(rounded)
             Dim c As String = ""
             ' The cents come from the amount rounded to two places and written with a period, so
             ' 1234.5 gives 50/100 and a whole amount 00/100.
-            Dim cTest() As String = Math.Round(amt, 2, MidpointRounding.AwayFromZero).ToString("0.00", Globalization.CultureInfo.InvariantCulture).Split(".")
+            Dim cTest() As String = rounded.ToString("0.00", Globalization.CultureInfo.InvariantCulture).Split(".")
             Dim bTmp As String = ""
             Dim sTmp As String = "DOLLARS"
             Dim sTmpLC As String = "Dollars"

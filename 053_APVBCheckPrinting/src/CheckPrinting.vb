@@ -1471,9 +1471,10 @@ Public Class CheckPrinting
     End Function
 
     Private Function GetAmountText(amt As Decimal, ByRef g As Graphics) As String
-        Dim check1 As String = ConvertCurrencyToEnglish(Math.Round(amt, 2, MidpointRounding.AwayFromZero))
+        Dim rounded As Decimal = Math.Round(amt, 2, MidpointRounding.AwayFromZero)
+        Dim check1 As String = ConvertCurrencyToEnglish(rounded)
         Dim amtText As String = ""
-        Dim dcstring() As String = Math.Round(amt, 2, MidpointRounding.AwayFromZero).ToString("0.00", System.Globalization.CultureInfo.InvariantCulture).Split("."c)
+        Dim dcstring() As String = rounded.ToString("0.00", System.Globalization.CultureInfo.InvariantCulture).Split("."c)
         Dim amtF As String = ""
         Dim strDollars As String = "DOLLARS"
         Dim strDollarsHoriz As String = "Dollars"
