@@ -379,8 +379,14 @@ Public Class AutoReconciliation
                 Return False
             End If
 
-            Dim ar As New AutoRec
+            Dim ar As AutoRec = Nothing
+            Dim ars As New List(Of AutoRec)
             For Each t As LanbeDex.Models.Transaction In report.Transactions
+                ar = ars.FirstOrDefault(Function(a) a.AccountNumber = t.BankAccountNumber)
+                If ar Is Nothing Then
+                    ar = New AutoRec
+                    ars.Add(ar)
+                End If
                 ar.AccountNumber = t.BankAccountNumber
 
                 If (ar.AccountID = 0 Or ar.ClientID = 0) Then
@@ -420,11 +426,13 @@ Public Class AutoReconciliation
                 End Select
             Next
 
-            If ar.ClientID <> 0 Then
-                If Not ar.Save(ldt, UserID, erMsg) Then
-                    Return False
+            For Each ar In ars
+                If ar.ClientID <> 0 Then
+                    If Not ar.Save(ldt, UserID, erMsg) Then
+                        Return False
+                    End If
                 End If
-            End If
+            Next
         Catch ex As Exception
             erMsg = ex.Message
             Return False
@@ -745,6 +753,7 @@ Public Class AutoReconciliation
             'Open the file for reading and strip out any line breaks
             Dim sr As New IO.StreamReader(filePath)
             Dim s As String = sr.ReadToEnd
+            sr.Close()
             'Remove all line breaks within a line
             s = s.Replace("/88", "")
             'Adjust the line break and comma for records that start with "16"
@@ -811,7 +820,7 @@ Public Class AutoReconciliation
                             ar.AutoRecItems.Add(newObj)
                         Case 88
                         Case 49
-                            If ar IsNot Nothing Then
+                            If ar IsNot Nothing AndAlso recs.Contains(ar) = False Then
                                 recs.Add(ar)
                             End If
                             ar = Nothing
@@ -881,9 +890,10 @@ Public Class AutoReconciliation
             'Open the file for reading
             Dim sr As New IO.StreamReader(filePath)
             Dim s As String = sr.ReadToEnd
+            sr.Close()
             s = s.Replace("/", vbCrLf)
 
-            Dim lines() As String = s.Split(vbNewLine)
+            Dim lines() As String = s.Split(New Char() {ControlChars.Cr, ControlChars.Lf})
 
             Dim recs As New ArrayList
 
@@ -971,7 +981,7 @@ Public Class AutoReconciliation
                                 newObj.RefNumber = rtNum
                                 ar.AutoRecItems.Add(newObj)
                             Catch ex As Exception
-
+                                Throw New Exception("Unable to read detail record: " & CStr(newlines(l)), ex)
                             End Try
 
                         Case 88
@@ -1046,6 +1056,7 @@ Public Class AutoReconciliation
             'Open the file for reading
             Dim sr As New IO.StreamReader(filePath)
             Dim s As String = sr.ReadToEnd
+            sr.Close()
             s = s.Replace("/", vbCrLf)
 
             Dim lines() As String = s.Split(vbNewLine)
@@ -1513,7 +1524,7 @@ Public Class AutoReconciliation
                     If ar.AutoRecItems.Count > 0 Then
                         count += ar.AutoRecItems.Count
                         ar.EndDate = New Date(630822816000000000L)
-                        ar.Save(mDT, SharedObjects.Globals.gUsr.RefID, eMsg)
+                        If Not ar.Save(mDT, SharedObjects.Globals.gUsr.RefID, eMsg) Then Return False
                     End If
                 Next
 
@@ -1579,6 +1590,7 @@ Public Class AutoReconciliation
                 End If
             Next
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -2112,7 +2124,7 @@ Public Class AutoReconciliation
                     .TranCode = line(columnMap.Item("TranCode"))
                     .CheckAmount = Decimal.Parse(line(columnMap.Item("CheckAmount")))
                     .ItemType = itemTypeMap.Item(line(columnMap.Item("ItemType")))
-                    .CheckNumber = Int64.Parse(line(columnMap.Item("CheckNumber")))
+                    If line(columnMap.Item("CheckNumber")).Trim <> "" Then .CheckNumber = Int64.Parse(line(columnMap.Item("CheckNumber")))
                     .RefNumber = line(columnMap.Item("RefNumber"))
                 End With
 
