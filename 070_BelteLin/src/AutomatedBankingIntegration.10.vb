@@ -22,9 +22,9 @@ Partial Public Class AutomatedBankingIntegration
     ''' receivables, written to a lockbox file and alerted on.
     ''' </summary>
     Private Sub ProcessLockboxByBank(bankId As Integer, batchDate As Date, inputFolderPath As String, usePriorAcctNumbers As Boolean, description As String)
-        ' The table is created once per call and shared by every batch in the loop. Rows are not
-        ' cleared between batches, so each import call and each success count sees every row added
-        ' so far in this call.
+        ' The table is created once per call and shared by every batch in the loop. Rows are
+        ' cleared at the start of each batch, so each import call and each success count sees only
+        ' the rows added for that batch.
         Dim lockboxRecords As New Integrations.Banking.LockboxDataTable
 
         If bankId <= 0 Then Throw New ArgumentException("Bank ID must be greater than zero.")
@@ -50,6 +50,7 @@ Partial Public Class AutomatedBankingIntegration
         Dim msg As String = ""
         Using d As New Data(mCNString, mWSURL, mCNType)
             For Each bb As Common_Objects.BankBatch In bankBatches
+                lockboxRecords.Clear()
                 Dim llr As New List(Of Common_Objects.LockboxRecord)
                 AddLog($"Loading lockbox records for {bb.BankBatchID} from bank ID {bb.BankID}.")
                 llr = LoadLockboxRecords(bb.BankBatchID, bankId)
@@ -62,8 +63,8 @@ Partial Public Class AutomatedBankingIntegration
 
                     Dim lastARTransactionID As Integer = 0
                     ' When the external ID is reported as already posted, the record takes the AR
-                    ' transaction ID found for it before it is saved.
-                    If IsRecordAlreadyPosted(lr.ExternalID, lastARTransactionID, d, msg) Then lr.ARTransactionID = lastARTransactionID
+                    ' transaction ID found for it and is marked posted before it is saved.
+                    If IsRecordAlreadyPosted(lr.ExternalID, lastARTransactionID, d, msg) Then lr.ARTransactionID = lastARTransactionID : lr.Posted = True
 
                     ' Unmatched records are counted whether or not they are posted. The count only
                     ' feeds the success message.
@@ -125,6 +126,7 @@ Partial Public Class AutomatedBankingIntegration
                 ' userID and to the success alert.
                 Dim POCID As Integer = 0
                 Dim lockboxID As Integer = 0
+                Dim lockboxFailed As Boolean = False
 
                 Try
                     Dim bankIntegrationPartner As BankIntegrationPartner = CommonFunctions.GetBankIntegrationPartner(bankId, d, Nothing)
@@ -169,6 +171,7 @@ Partial Public Class AutomatedBankingIntegration
                         Throw New Exception(eMessage)
                     End If
                 Catch ex As Exception
+                    lockboxFailed = True
                     ' Any failure in the block above, from the partner lookup through the import,
                     ' is alerted here. The loop then goes on with the same batch's alerts and its
                     ' save.
@@ -258,7 +261,7 @@ Partial Public Class AutomatedBankingIntegration
                         Dim eMessage As String = ""
                         If Not RebuildLockboxReports(bb.BankBatchID, eMessage) Then
                             AddLog("Error rebuilding lockbox report.")
-                            AddLog(msg)
+                            AddLog(eMessage)
                             Throw New Exception(eMessage)
                         End If
                     End If
@@ -266,8 +269,9 @@ Partial Public Class AutomatedBankingIntegration
                 End If
 
                 Dim bbErrorMessage As String = ""
-                bb.LockboxSuccess = True
+                bb.LockboxSuccess = Not lockboxFailed
                 bb.Save(d, bbErrorMessage)
+                If Not String.IsNullOrEmpty(bbErrorMessage) Then AddLog(bbErrorMessage)
 
             Next
         End Using
@@ -279,92 +283,93 @@ Partial Public Class AutomatedBankingIntegration
     ''' </summary>
     Private Sub DownloadBankBatches(bankId As Integer, batchDate As Date, usePriorAcctNumbers As Boolean)
 
-        Dim d As New Data(mCNString, mWSURL, mCNType)
-        Dim bankIntegrationPartner As BankIntegrationPartner = CommonFunctions.GetBankIntegrationPartner(bankId, d, Nothing)
+        Using d As New Data(mCNString, mWSURL, mCNType)
+            Dim bankIntegrationPartner As BankIntegrationPartner = CommonFunctions.GetBankIntegrationPartner(bankId, d, Nothing)
 
-        If bankIntegrationPartner Is Nothing Then
-            Throw New ArgumentException($"Unable to load integration partner info for the bank with the specified ID ({bankId}).")
-        End If
+            If bankIntegrationPartner Is Nothing Then
+                Throw New ArgumentException($"Unable to load integration partner info for the bank with the specified ID ({bankId}).")
+            End If
 
-        ' These credential checks run before any API client is created, so a missing value fails
-        ' without a call to the bank.
-        If String.IsNullOrEmpty(bankIntegrationPartner.ClientId) Then
-            Throw New Configuration.ConfigurationErrorsException("Unable to download bank batches because the AppID is missing.")
-        End If
-        If String.IsNullOrEmpty(bankIntegrationPartner.ClientSecret) Then
-            Throw New Configuration.ConfigurationErrorsException("Unable to download bank batches because the Client Secret is missing.")
-        End If
+            ' These credential checks run before any API client is created, so a missing value fails
+            ' without a call to the bank.
+            If String.IsNullOrEmpty(bankIntegrationPartner.ClientId) Then
+                Throw New Configuration.ConfigurationErrorsException("Unable to download bank batches because the AppID is missing.")
+            End If
+            If String.IsNullOrEmpty(bankIntegrationPartner.ClientSecret) Then
+                Throw New Configuration.ConfigurationErrorsException("Unable to download bank batches because the Client Secret is missing.")
+            End If
 
-        Dim integratedBank As IIntegratedBank
-        Try
-            integratedBank = GetIntegratedBank(bankIntegrationPartner)
-        Catch ex As Exception
-            Throw New DataException("Error loading integration partner from Caliber.", ex)
-        End Try
-        ' GetIntegratedBank returns Nothing for any partner ID it does not handle, and that case
-        ' ends up here.
-        If integratedBank Is Nothing Then
-            Throw New NotImplementedException("Bank does not implement IIntegratedBank.")
-        End If
+            Dim integratedBank As IIntegratedBank
+            Try
+                integratedBank = GetIntegratedBank(bankIntegrationPartner)
+            Catch ex As Exception
+                Throw New DataException("Error loading integration partner from Caliber.", ex)
+            End Try
+            ' GetIntegratedBank returns Nothing for any partner ID it does not handle, and that case
+            ' ends up here.
+            If integratedBank Is Nothing Then
+                Throw New NotImplementedException("Bank does not implement IIntegratedBank.")
+            End If
 
-        Dim bankBatch As Integrations.Banking.BankBatch
-        Try
-            bankBatch = integratedBank.GetBankBatch(customerId:=bankIntegrationPartner.CustomerId, batchDate:=batchDate, bankId:=bankId)
-        Catch ex As Exception
-            Throw New Exception("Error getting bank batches from the bank's API.", ex)
-        End Try
+            Dim bankBatch As Integrations.Banking.BankBatch
+            Try
+                bankBatch = integratedBank.GetBankBatch(customerId:=bankIntegrationPartner.CustomerId, batchDate:=batchDate, bankId:=bankId)
+            Catch ex As Exception
+                Throw New Exception("Error getting bank batches from the bank's API.", ex)
+            End Try
 
-        ' The counts and flags are reset before saving. AttributeDataCount is the number of
-        ' lockbox transactions, and Success stays False until every record is saved.
-        bankBatch.BankId = bankId
-        bankBatch.AttributeDataCount = bankBatch.LockboxTransactions.Count
-        bankBatch.CheckCount = 0
-        bankBatch.LockboxCheckCount = 0
-        bankBatch.PaymentCount = 0
-        bankBatch.StatementAlertSent = False
-        bankBatch.StatementCount = 0
-        bankBatch.Success = False
-        bankBatch.TransactionCount = 0
-        bankBatch.TransactionSuccess = False
+            ' The counts and flags are reset before saving. AttributeDataCount is the number of
+            ' lockbox transactions, and Success stays False until every record is saved.
+            bankBatch.BankId = bankId
+            bankBatch.AttributeDataCount = bankBatch.LockboxTransactions.Count
+            bankBatch.CheckCount = 0
+            bankBatch.LockboxCheckCount = 0
+            bankBatch.PaymentCount = 0
+            bankBatch.StatementAlertSent = False
+            bankBatch.StatementCount = 0
+            bankBatch.Success = False
+            bankBatch.TransactionCount = 0
+            bankBatch.TransactionSuccess = False
 
-        ' The batch and its records are stored only when this check returns False. Otherwise
-        ' nothing is saved on this call.
-        If Not BankBatchDownloadedSuccessfully(bankBatch) Then
+            ' The batch and its records are stored only when this check returns False. Otherwise
+            ' nothing is saved on this call.
+            If Not BankBatchDownloadedSuccessfully(bankBatch) Then
 
-            ' The first save sets bankBatch.Id from @NewID. Each record below copies that Id into
-            ' BatchId, so this save must come before the record loop.
-            SaveBankBatch(bankBatch)
+                ' The first save sets bankBatch.Id from @NewID. Each record below copies that Id into
+                ' BatchId, so this save must come before the record loop.
+                SaveBankBatch(bankBatch)
 
-            For Each lockboxRecord As Integrations.Banking.LockboxRecord In bankBatch.LockboxTransactions
-                '   Match with AR
-                Dim lbInfo As Common_Objects.LockboxRecord
-                ' When no account data is found, the record keeps the values it came with and is
-                ' still saved.
-                lbInfo = GetLockboxExtraData(lockboxRecord.UnitAccountNumber, usePriorAcctNumbers, lockboxRecord.LockboxCode, "")
-                If lbInfo IsNot Nothing Then
-                    lockboxRecord.UnitAccountId = lbInfo.UnitAccountID
-                    lockboxRecord.Description = lbInfo.Description
-                    lockboxRecord.PostingCodeId = lbInfo.PostingCodeID
-                    lockboxRecord.Matched = True
-                End If
-                lockboxRecord.BatchId = bankBatch.Id
-                lockboxRecord.BankBatchId = bankBatch.BankBatchId
-                Try
-                    ' A failed bank account lookup is logged, and the record is saved with
-                    ' whatever BankAccountNumber it already held.
-                    lockboxRecord.BankAccountNumber = GetBankAccountNumber(lockboxRecord.LockboxCode, d)
-                Catch ex As Exception
-                    AddLog(FormatErrorMessage(ex, 1))
-                End Try
-                SaveLockboxRecord(lockboxRecord)
-            Next
+                For Each lockboxRecord As Integrations.Banking.LockboxRecord In bankBatch.LockboxTransactions
+                    '   Match with AR
+                    Dim lbInfo As Common_Objects.LockboxRecord
+                    ' When no account data is found, the record keeps the values it came with and is
+                    ' still saved.
+                    lbInfo = GetLockboxExtraData(lockboxRecord.UnitAccountNumber, usePriorAcctNumbers, lockboxRecord.LockboxCode, "")
+                    If lbInfo IsNot Nothing Then
+                        lockboxRecord.UnitAccountId = lbInfo.UnitAccountID
+                        lockboxRecord.Description = lbInfo.Description
+                        lockboxRecord.PostingCodeId = lbInfo.PostingCodeID
+                        lockboxRecord.Matched = True
+                    End If
+                    lockboxRecord.BatchId = bankBatch.Id
+                    lockboxRecord.BankBatchId = bankBatch.BankBatchId
+                    Try
+                        ' A failed bank account lookup is logged, and the record is saved with
+                        ' whatever BankAccountNumber it already held.
+                        lockboxRecord.BankAccountNumber = GetBankAccountNumber(lockboxRecord.LockboxCode, d)
+                    Catch ex As Exception
+                        AddLog(FormatErrorMessage(ex, 1))
+                    End Try
+                    SaveLockboxRecord(lockboxRecord)
+                Next
 
-            ' Success becomes True only after every record has been saved. If SaveLockboxRecord
-            ' throws, the batch stays stored with Success False.
-            bankBatch.Success = True
-            SaveBankBatch(bankBatch)
+                ' Success becomes True only after every record has been saved. If SaveLockboxRecord
+                ' throws, the batch stays stored with Success False.
+                bankBatch.Success = True
+                SaveBankBatch(bankBatch)
 
-        End If
+            End If
+        End Using
     End Sub
 
     ''' <summary>
@@ -524,7 +529,7 @@ Partial Public Class AutomatedBankingIntegration
         Using d As New Data(mCNString, mWSURL, mCNType)
             If d.ExecuteSPFill("LoadLockboxCodesForIntegratedBank", paramList, "LB", ds, eMessage) Then
                 For Each row As DataRow In ds.Tables("LB").Rows
-                    If row("LockboxCode") IsNot Nothing Then
+                    If Not IsDBNull(row("LockboxCode")) Then
                         result.Add(CStr(row("LockboxCode")))
                     End If
                 Next
