@@ -74,8 +74,8 @@ Partial Public Class AutomatedBankingIntegration
                     dtBatches = GetBatches(quaveno, dHardDate, erMsg)
                     AddLog("EMSG 7: " & erMsg)
                     erMsg = "8"
-                    AddLog("Batches Count: " & CStr(dtBatches.Count))
                     If Not dtBatches Is Nothing Then
+                        AddLog("Batches Count: " & CStr(dtBatches.Count))
                         erMsg = "9"
                         ' The list is pruned in place. The Nothing check after it covers the call
                         ' leaving no list.
