@@ -270,9 +270,11 @@ Partial Public Class AutomatedBankingIntegration
 
                             sql = "UPDATE LockboxReports SET TransCount = " & CStr(r.TransCount) & " WHERE ReportID = " & iNull(rptid, 1, True)
 
-                            ' The result of this update is not checked and does not change the
-                            ' return value.
-                            cDT.ExecuteSQL(sql, ermsg, Nothing)
+                            ' A failed update stops the run and returns False.
+                            If Not cDT.ExecuteSQL(sql, ermsg, Nothing) Then
+                                ermsg = "Unable to update lockbox report transaction count: " & ermsg
+                                Return False
+                            End If
 
                         End If
 
