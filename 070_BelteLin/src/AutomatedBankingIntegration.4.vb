@@ -213,7 +213,7 @@ Partial Public Class AutomatedBankingIntegration
                                                         Else
                                                             rr.Posted = True 'was already posted to CFD
                                                         End If
-                                                        rr.ARTransactionID = 0
+                                                        If Not isAlreadyPosted Then rr.ARTransactionID = 0
                                                         ' Before saving, ExtraData is replaced with the JSON
                                                         ' of the record itself rather than the bank's item.
                                                         rr.ExtraData = elmenia.GetJSON(rr)
