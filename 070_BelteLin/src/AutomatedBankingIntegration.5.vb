@@ -257,8 +257,12 @@ Partial Public Class AutomatedBankingIntegration
                                 BuildParam.BuildParam(OleDb.OleDbType.LongVarChar, tpId.ToString, "@BankAccountNumber")}.ToArray(GetType(OleDb.OleDbParameter))
 
                             ' Commit runs only after AutoRec has accepted this account's items.
-                            LDT.ExecuteSP("[ELMENIA_CommitItems]", params3, eMsg)
+                            If Not LDT.ExecuteSP("[ELMENIA_CommitItems]", params3, eMsg) Then
+                                Return False
+                            End If
                         End If
+                    Else
+                        Return False
                     End If
                 Next
             Next
