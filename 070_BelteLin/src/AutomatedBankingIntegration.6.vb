@@ -32,7 +32,7 @@ Partial Public Class AutomatedBankingIntegration
                     CheckID = iNull(row("LockboxCheckID"), 0)
 					If CheckID > 0 Then
                         cmdText = "EXEC WriteToLockboxDocumentsTable " & iNull(CheckID) & ", " & iNull(TicketCheckID) & ", " & sNull(BatchID)
-                        ldt.ExecuteSQL(cmdText, erMsg)
+                        If Not ldt.ExecuteSQL(cmdText, erMsg) Then Throw New Exception(erMsg)
                     End If
                 Next
             Case LockboxSources.CaliberServiceAPI
@@ -46,7 +46,7 @@ Partial Public Class AutomatedBankingIntegration
                         If linkedTransaction IsNot Nothing Then TicketCheckID = CType(linkedTransaction.DocumentID, Integer)
                         If CheckID > 0 Then
                             cmdText = "EXEC WriteToLockboxDocumentsTable " & iNull(CheckID) & ", " & iNull(TicketCheckID) & ", " & sNull(BatchID)
-                            ldt.ExecuteSQL(cmdText, erMsg)
+                            If Not ldt.ExecuteSQL(cmdText, erMsg) Then Throw New Exception(erMsg)
                         End If
                     End If
                 Next
@@ -55,7 +55,7 @@ Partial Public Class AutomatedBankingIntegration
                     CheckID = iNull(row("LockboxCheckID"), 0)
                     If CheckID > 0 Then
                         cmdText = "EXEC WriteToLockboxDocumentsTable " & iNull(CheckID) & ", " & iNull(TicketCheckID) & ", " & sNull(BatchID)
-                        ldt.ExecuteSQL(cmdText, erMsg)
+                        If Not ldt.ExecuteSQL(cmdText, erMsg) Then Throw New Exception(erMsg)
                     End If
                 Next
         End Select
