@@ -125,15 +125,16 @@ Partial Public Class AutomatedBankingIntegration
 
             Dim priorAccountNumber As String = lboxTrans.MemberID
             Dim trimmedMemberID As String = lboxTrans.MemberID
-            ' Leading zeros are stripped only to measure the significant length. Left and Right
-            ' below still read the untrimmed MemberID. An all-zero ID trims to an empty string and
-            ' matches neither branch. Any length other than 9 or 10 leaves accountNumber empty.
+            ' Leading zeros are stripped only to measure the significant length. A significant
+            ' length of 10 is split from the right-hand 10 characters, one of 9 takes the right-hand
+            ' 9. An all-zero ID trims to an empty string and matches neither branch. Any other
+            ' length leaves accountNumber empty.
             Do While trimmedMemberID.StartsWith("0")
                 trimmedMemberID = trimmedMemberID.Substring(1)
             Loop
             If Len(trimmedMemberID) = 10 Then ' member ID + tAcctID
 
-                accountNumber = Left(lboxTrans.MemberID, 9)
+                accountNumber = Left(Right(lboxTrans.MemberID, 10), 9)
                 tAccount = Right(lboxTrans.MemberID, 1)
                 Dim tAcctRows() As DataRow = mDSTAccts.Tables("TA").Select("SystemTAcctID = " & xNullFunctions.sNull(tAccount, 1))
                 ' When several rows share the system code, the last one wins.
@@ -143,7 +144,7 @@ Partial Public Class AutomatedBankingIntegration
 
             ElseIf Len(trimmedMemberID) = 9 Then
 
-                accountNumber = lboxTrans.MemberID
+                accountNumber = Right(lboxTrans.MemberID, 9)
 
             End If
 
