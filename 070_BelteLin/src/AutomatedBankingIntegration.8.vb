@@ -558,21 +558,18 @@ Partial Public Class AutomatedBankingIntegration
             Dim result As String = ""
             Dim doLoop As Boolean = False
 
-            ' The month and day are appended without padding, unlike myDate. For example,
-            ' month 3 and day 5 give "...-35", and two different dates can produce the same
-            ' name. The name is always built from the requested date, not the earlier date
-            ' that actually returned a file.
+            ' These starting names are replaced once a file is found. The saved name is
+            ' built from the date that actually returned the file, with the month and day
+            ' padded to two digits like myDate.
             Dim basefilename As String = "Statement-" + assoccode + "-" & statementdate.Year & statementdate.Month & statementdate.Day
             Dim inputFileName As String = "Statement-" + assoccode + "-" & statementdate.Year & statementdate.Month & statementdate.Day
             Dim outputfileExt As String = ".pdf"
             Dim fileCount As Integer = 1
             For i As Integer = 0 To 7 ' giving us a seven day window to look for the statement files. If errors occur from us not finding the files when FTP server is done holding them then we need to increase the day count.
 
-                ' The subtraction compounds because statementdate is reassigned each pass, so
-                ' the offsets from the requested date are 0, 1, 3, 6, 10, 15, 21 and 28 days.
-                ' For example, on pass i = 3 the date moves 3 more days back from the pass
-                ' before, landing 6 days before the original date.
-                statementdate = statementdate.AddDays(-i)
+                ' Each pass after the first moves one day back, so the offsets from the
+                ' requested date are 0 through 7 days.
+                statementdate = statementdate.AddDays(-Min(i, 1))
                 myDate = Ensure2Digits(statementdate.Month).ToString() + "/" + Ensure2Digits(statementdate.Day).ToString() + "/" + statementdate.Year.ToString()
                 Dim f As Byte() = Nothing
                 result = hoadts.GetStatementFileData(username, pword, myDate, assoccode, f, filename, fileext)
@@ -610,6 +607,8 @@ Partial Public Class AutomatedBankingIntegration
                     'write the file to the smartstreet directory for the association.
 
                     Dim targetName As String = filePath
+                    basefilename = "Statement-" + assoccode + "-" & statementdate.Year & Ensure2Digits(statementdate.Month).ToString() & Ensure2Digits(statementdate.Day).ToString()
+                    inputFileName = basefilename
                     If Not targetName.EndsWith("\") Then
                         targetName += "\"
 
