@@ -255,8 +255,8 @@ Partial Public Class AutomatedBankingIntegration
 
                     WriteToLockboxDocumentsTable(Enums.LockboxSources.UnionBank, dt, Nothing, oData)
 
-                    oBankBatch.RecordsPosted += dt.Rows.Count
-                    UnionPassed = dt.Rows.Count
+                    oBankBatch.RecordsPosted = iProcPostCount
+                    UnionPassed = iProcPostCount
                 End If
             Else
                 UnionPassed = 0
