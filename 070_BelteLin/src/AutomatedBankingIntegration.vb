@@ -226,11 +226,12 @@ Partial Public Class AutomatedBankingIntegration
             Dim numdays As Long = DateDiff(DateInterval.Day, dHardDate, Date.Today) - 1
 
 
-            ' Any failure here is swallowed and leaves the list empty, so every day in the range
-            ' is treated as unposted.
+            ' Any failure here is passed to the caller before any day in the range is
+            ' posted.
             Try
                 listLastProcessedDates.AddRange(GetDatesForProcessedBankBatches(BankID, dHardDate))
             Catch ex As Exception
+                Throw
             End Try
 
             For i As Integer = 0 To numdays
