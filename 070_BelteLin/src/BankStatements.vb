@@ -28,8 +28,8 @@ Public Class BankStatements
                     ' function still returns True.
                     Select Case mBankType
                         Case Enums.BankTypes.Merchant
-                            Dim dateStr As String = mFile.Name.Substring(mFile.Name.IndexOf("Statements - ") + 13).ToLower.Replace(".zip", "")
                             Try
+                                Dim dateStr As String = mFile.Name.Substring(mFile.Name.IndexOf("Statements - ") + 13).ToLower.Replace(".zip", "")
 
                                 ' Expects MMDDYYYY just before ".zip", e.g. "Statements -
                                 ' 01312024.zip" gives 31 Jan 2024. A name that doesn't match
@@ -87,7 +87,10 @@ Public Class BankStatements
                                     BankStatement.ClientID = ClientID
                                     BankStatement.StatementDate = StatementDate
                                     BankStatement.Bin = Buffer
-                                    BankStatement.Save(mData, sEr)
+                                    If Not BankStatement.Save(mData, sEr) Then
+                                        erMsg = sEr
+                                        Return False
+                                    End If
                                 End If
                             Next
                     End Select
