@@ -74,6 +74,7 @@ Public Class CaliberGatewayPayLease
                         End If
 
                         For Each lc As String In lockboxCodes
+                            client_added = False
                             'get list of client properties and compare
                             For Each prop As PayLeaseAPI.Classes.Property In properties
                                 ' Lockbox codes match gateway PropertyIDs without regard to case.
@@ -436,16 +437,16 @@ Public Class CaliberGatewayPayLease
                             ' transaction IDs.
                             If tr.TransactionID = transactionID Then
                                 'update the transaction
-                                sql = "EXEC CPG_UpdateTransaction " & xNullFunctions.sNull(transactionID, 1, True) & ", " & xNullFunctions.sNull(xNullFunctions.sNull(dr("Status"), 0, True).ToUpper, 1, True)
+                                sql = "EXEC CPG_UpdateTransaction " & xNullFunctions.sNull(transactionID, 1, True) & ", " & xNullFunctions.sNull(xNullFunctions.sNull(tr.Status, 0, True).ToUpper, 1, True)
                                 _dt.ExecuteSQL(sql, eMsg, Nothing)
 
                                 'send an alert if we got the status REFUNDED or RETURNED
-                                Select Case xNullFunctions.sNull(dr("Status"), 0, True).ToUpper
+                                Select Case xNullFunctions.sNull(tr.Status, 0, True).ToUpper
                                     Case "RETURNED", "REFUNDED"
 
                                         ' ARTransactionID is passed so the alert can open the
                                         ' Returned Item Wizard for that AR transaction.
-                                        Call SendAlert(AlmeVo.Enums.AlertEventTypes.PaymentReturned, "A payment made via the Caliber Payment Gateway was " & IIf(xNullFunctions.sNull(dr("Status"), 0, True).ToUpper = "REFUNDED", "refunded", "returned") & " to the owner and needs to be reversed in Caliber.  Double-click this alert to open the Returned Item Wizard.", CInt(xNullFunctions.iNull(dr("ARTransactionID"), 0, True)), 0, 9, _dt.ConnectionString, _dt.URL, _dt.ConnectionType, eMsg, _logPath, False)
+                                        Call SendAlert(AlmeVo.Enums.AlertEventTypes.PaymentReturned, "A payment made via the Caliber Payment Gateway was " & IIf(xNullFunctions.sNull(tr.Status, 0, True).ToUpper = "REFUNDED", "refunded", "returned") & " to the owner and needs to be reversed in Caliber.  Double-click this alert to open the Returned Item Wizard.", CInt(xNullFunctions.iNull(dr("ARTransactionID"), 0, True)), 0, 9, _dt.ConnectionString, _dt.URL, _dt.ConnectionType, eMsg, _logPath, False)
 
                                 End Select
 
