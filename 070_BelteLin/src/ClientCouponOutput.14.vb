@@ -24,9 +24,9 @@ Partial Public Class ClientCouponOutput
         Try
             Dim amount As String
             ' Math.Round defaults to banker's rounding, so 2.345 becomes 2.34 and 2.355 becomes
-            ' 2.36. The implicit conversion to String keeps the decimal's scale, so 12.5 gives
+            ' 2.36. The conversion to String keeps the decimal's scale, so 12.5 gives
             ' "12.5", not "12.50", which is why the padding below is needed.
-            amount = Math.Round(input, 2)
+            amount = Math.Round(input, 2).ToString(Globalization.CultureInfo.InvariantCulture)
             If amount.Contains(".") Then
                 Dim sParts() As String = amount.Split(".")
                 If sParts.Length = 2 Then
@@ -213,8 +213,8 @@ Partial Public Class ClientCouponOutput
             Dim temp As String = ""
             If NewStyle Then
                 ' The list is loaded only once per instance and never refreshed. If the fill call
-                ' returns False, the list stays empty but is no longer Nothing, so there is no
-                ' retry and every later lookup falls back to the plain ID.
+                ' returns False, the error is logged and the list is reset to Nothing, so the next
+                ' lookup loads it again and this lookup falls back to the plain ID.
                 If mARTAcctObjects Is Nothing Then
                     mARTAcctObjects = New ArrayList()
                     temp = "EXEC [GetSystemTAccts]"
@@ -225,6 +225,15 @@ Partial Public Class ClientCouponOutput
                             Dim ComboObj As New SharedObjects.ComboObj(CInt(xNullFunctions.iNull(row("TAcctID"), 0, True)), xNullFunctions.sNull(row("SystemTAcctID"), 0, True))
                             mARTAcctObjects.Add(ComboObj)
                         Next
+                    Else
+                        mARTAcctObjects = Nothing
+                        MethodTimeLogger.Fault(GetType(ClientCouponOutput).GetMethod("GetTAcctNumber",
+                                                                   Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic,
+                                                                   Nothing,
+                                                                   New Type() {GetType(Integer), GetType(Boolean)},
+                                                                   Nothing),
+                                               New Exception(errorMessage))
+                        Return TAcctID.ToString()
                     End If
                 End If
                 ' This is a linear scan. If the list holds duplicate IDs, the first one loaded
