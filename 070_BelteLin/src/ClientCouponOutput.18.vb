@@ -253,9 +253,10 @@ Partial Public Class ClientCouponOutput
 
         Try
             If qrUrlsResponse.Count > 0 Then
-                ' Find returns only the first request for the client, so accounts held on later
-                ' requests with the same ClientId are never found here.
-                Dim clientFromResponse As QRRequest = qrUrlsResponse.Find(Function(qrClient) qrClient.ClientId = clientId)
+                ' Find returns the first request for the client that holds the account, so accounts
+                ' held on later requests with the same ClientId are found as well.
+                Dim clientFromResponse As QRRequest = qrUrlsResponse.Find(Function(qrClient) qrClient.ClientId = clientId AndAlso
+                                                                              qrClient.Accounts.Any(Function(ca) ca.AccountId = account))
 
                 If clientFromResponse IsNot Nothing AndAlso Not String.IsNullOrEmpty(account) AndAlso _
                    clientFromResponse.Accounts.Where(Function(ca) ca.AccountId = account).Any() Then
