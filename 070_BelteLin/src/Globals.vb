@@ -115,7 +115,7 @@ Public Module Globals
 
 
     ''' <summary>
-    ''' Same as SendAlert except that it hands the alert to ProcessAlert.
+    ''' Same as SendAlert; the alert is processed by ProcessAlertNonThreaded before this returns.
     ''' </summary>
     Public Function SendAlertNonThreaded(ByVal aEventType As Enums.AlertEventTypes, ByVal aText As String, ByVal aSourceID As Int32, ByVal aSourceReportID As Int32, ByVal aSourceType As Enums.AlertSourceTypes, ByVal cnstring As String, ByVal wsurl As String, ByVal cntype As Enums.ConnectionTypes, ByRef erMsg As String, ByVal logPath As String, ByVal bSendMessages As Boolean) As Boolean
 
@@ -132,7 +132,7 @@ Public Module Globals
 
             Dim aEngine As New Alerts.AlertEngine(cnstring, wsurl, cntype)
             aEngine.LogFilePath = logPath
-            aEngine.ProcessAlert(a, bSendMessages)
+            aEngine.ProcessAlertNonThreaded(a, bSendMessages)
 
         Catch ex As Exception
             erMsg = ex.Message
