@@ -19,6 +19,8 @@ Partial Public Class LockboxValidationFile
             If bIncludeCurrent = True And bInclude10Digit = False And bInclude9Digit = False Then
                 bInclude10Digit = True
             End If
+            Dim fileOut As IO.FileStream = Nothing
+            Dim fileOutWriter As IO.StreamWriter = Nothing
             Try
                 Dim cValidations As CaliberData.Data
                 cValidations = New CaliberData.Data(cnString, wsURL, cnType)
@@ -26,8 +28,6 @@ Partial Public Class LockboxValidationFile
                 ' The path is added first so any error text appended later follows it.
                 erMsg &= outputPath & vbCrLf
 
-                Dim fileOut As IO.FileStream
-                Dim fileOutWriter As IO.StreamWriter
                 Dim sSQL As String
                 Dim coID As String
                 ' FileMode.Create replaces any existing file at outputPath as soon as it opens,
@@ -321,7 +321,8 @@ Partial Public Class LockboxValidationFile
                 erMsg &= ex.Message
                 Return False
             Finally
-
+                If fileOutWriter IsNot Nothing Then fileOutWriter.Dispose()
+                If fileOut IsNot Nothing Then fileOut.Dispose()
             End Try
             Return True
         Catch methodEx As Exception
