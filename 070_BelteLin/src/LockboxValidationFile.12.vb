@@ -26,14 +26,16 @@ Partial Public Class LockboxValidationFile
             If bIncludeCurrent And (bInclude10Digit = False) And (bInclude9Digit = False) Then
                 bInclude10Digit = True
             End If
+            Dim fs As FileStream = Nothing
+            Dim sw As StreamWriter = Nothing
             Try
                 Dim Data As New CaliberData.Data(cnString, wsURL, cnType)
                 ' The output path is recorded first, so any error message that follows names the
                 ' file it concerns.
                 erMsg &= outputPath & vbNewLine
                 ' FileMode.Create overwrites any existing file at outputPath.
-                Dim fs As New FileStream(outputPath, FileMode.Create, FileAccess.ReadWrite)
-                Dim sw As New StreamWriter(fs)
+                fs = New FileStream(outputPath, FileMode.Create, FileAccess.ReadWrite)
+                sw = New StreamWriter(fs)
                 Dim sSql As String = ""
                 Dim sMgmtCoID As String = ""
                 sSql = "SELECT MgmtCoID FROM Banks WHERE BankID = " & xNullFunctions.iNull(mBankID, 1)
@@ -304,7 +306,8 @@ Partial Public Class LockboxValidationFile
                 Return False
 
             Finally
-
+                If sw IsNot Nothing Then sw.Dispose()
+                If fs IsNot Nothing Then fs.Dispose()
             End Try
             Return True
 
