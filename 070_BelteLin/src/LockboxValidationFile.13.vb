@@ -29,6 +29,8 @@ Partial Public Class LockboxValidationFile
                 bInclude10Digit = True
             End If
         End If
+        Dim fsFile As FileStream = Nothing
+        Dim swFile As StreamWriter = Nothing
         Try
             ''Open Connection
             Dim cData As New CaliberData.Data(cnString, wsURL, cnType)
@@ -38,8 +40,8 @@ Partial Public Class LockboxValidationFile
             erMsg &= outputPath & vbCrLf
 
             ' FileMode.Create replaces an existing file at this path.
-            Dim fsFile As New FileStream(outputPath, FileMode.Create, FileAccess.ReadWrite)
-            Dim swFile As New StreamWriter(fsFile)
+            fsFile = New FileStream(outputPath, FileMode.Create, FileAccess.ReadWrite)
+            swFile = New StreamWriter(fsFile)
 
             Dim SQL As String = ""
             Dim mgmtCoID As String = ""
@@ -351,6 +353,8 @@ Partial Public Class LockboxValidationFile
             erMsg &= ex.Message
             Return False
         Finally
+            If swFile IsNot Nothing Then swFile.Dispose()
+            If fsFile IsNot Nothing Then fsFile.Dispose()
         End Try
 
         Return True
