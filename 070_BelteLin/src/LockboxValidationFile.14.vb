@@ -27,12 +27,14 @@ Partial Public Class LockboxValidationFile
 
 		Try
 
+			Dim lbOutputFile As FileStream = Nothing
+			Dim output As StreamWriter = Nothing
 			Try
 				' Instantiate the Data object
 				Dim myData As New CaliberData.Data(cnString, wsURLstr, cnType)
 				' Setup the LockBox fie stream and writer
-				Dim lbOutputFile As New FileStream(outputPath, FileMode.Create, FileAccess.ReadWrite)
-				Dim output As New StreamWriter(lbOutputFile)
+				lbOutputFile = New FileStream(outputPath, FileMode.Create, FileAccess.ReadWrite)
+				output = New StreamWriter(lbOutputFile)
 
 				' get the mgmt coID
 				Dim sql As String = ""
@@ -275,7 +277,8 @@ Partial Public Class LockboxValidationFile
 				erMsg = ex.Message
 				Return False
 			Finally
-
+				If output IsNot Nothing Then output.Dispose()
+				If lbOutputFile IsNot Nothing Then lbOutputFile.Dispose()
 
 			End Try
 
