@@ -43,8 +43,8 @@ Partial Public Class LockboxValidationFile
                 xmlDoc.InsertBefore(xmlDoc.CreateXmlDeclaration("1.0", "utf-8", String.Empty), xmlDoc.DocumentElement)
                 returnVal = New CaliberData.Data(cnString, wsURLstr, cnType)
                 ' FileMode.Create overwrites any existing file at outputPath.
-                Dim vFileStream As New FileStream(outputPath, FileMode.Create, FileAccess.ReadWrite)
-                Dim vStreamWriter As New StreamWriter(vFileStream)
+                Using vFileStream As New FileStream(outputPath, FileMode.Create, FileAccess.ReadWrite)
+                Using vStreamWriter As New StreamWriter(vFileStream)
                 Dim cmcString As String = ""
                 Dim sqlstr As String = "SELECT MgmtCoID FROM Banks WHERE BankID = " & xNullFunctions.iNull(mBankID, 1)
                 If Not returnVal.SelectScalarString(sqlstr, cmcString, erMsg) Then Return False
@@ -114,24 +114,24 @@ Partial Public Class LockboxValidationFile
                     If CurrentClientID <> xNullFunctions.iNull(v("ClientID")) Then newAccount = True
                     If Account <> xNullFunctions.sNull(v("LockboxID")) Then newAccount = True
                     If newAccount Then
-                        ChargeNode = xmlDoc.CreateElement(CStr(1), "Association", "")
+                        ChargeNode = xmlDoc.CreateElement("Association")
                         AssociationsNode.AppendChild(ChargeNode)
-                        xNode = xmlDoc.CreateElement(CStr(1), "AssociationName", "")
+                        xNode = xmlDoc.CreateElement("AssociationName")
                         managementName = xNullFunctions.sNull(v("ClientName"))
                         xNode.InnerXml = CleanNodeText(managementName)
                         ChargeNode.AppendChild(xNode)
-                        xNode = xmlDoc.CreateElement(CStr(1), "AssociationID", "")
+                        xNode = xmlDoc.CreateElement("AssociationID")
                         xNode.InnerXml = xNullFunctions.sNull(v("LockBoxID"))
                         ChargeNode.AppendChild(xNode)
 
-                        assocNodeList1 = xmlDoc.CreateElement(CStr(1), "Members", "")
+                        assocNodeList1 = xmlDoc.CreateElement("Members")
                         ChargeNode.AppendChild(assocNodeList1)
                         CurrentClientID = xNullFunctions.iNull(v("ClientID"))
                         ' get the client's frequency
                         Dim clientRows() As DataRow = fileDS.Tables("FRQ").Select("ClientID = " & xNullFunctions.iNull(CurrentClientID, 1))
                         ' If several FRQ rows match, the last one wins. With no match, or a
-                        ' frequency outside these four, frequencyStr keeps the previous client's
-                        ' letter, or "" for the first client.
+                        ' frequency outside these four, frequencyStr is "".
+                        frequencyStr = ""
                         For Each assocrow As DataRow In clientRows
                             enumFrequency = xNullFunctions.iNull(assocrow("Frequency"))
                             Select Case enumFrequency
@@ -156,8 +156,10 @@ Partial Public Class LockboxValidationFile
                         Dim cnt As Integer = 0
                         ' Only the first two TA rows for the client are used. The first gives the
                         ' suffix for MemberID, the second the suffix and name for MemberID3. With
-                        ' only one row, CurrentAcctID and CurrentAcctName keep whatever an earlier
-                        ' client set.
+                        ' only one row, CurrentAcctID and CurrentAcctName are "".
+                        PriorAcctID = ""
+                        CurrentAcctID = ""
+                        CurrentAcctName = ""
                         For Each SystemTransAcctRow As DataRow In dsTransAccounts.Tables("TA").Select("ClientID = " & xNullFunctions.iNull((v("ClientID")), 1))
                             If cnt = 0 Then
                                 PriorAcctID = xNullFunctions.sNull(SystemTransAcctRow("SystemTAcctID"))
@@ -174,7 +176,7 @@ Partial Public Class LockboxValidationFile
 
                     ' Each row becomes one Member, appended to the Members list of the association
                     ' opened last.
-                    ChargeNode = xmlDoc.CreateElement(CStr(1), "Member", "")
+                    ChargeNode = xmlDoc.CreateElement("Member")
 
                     PriorAccount = ""
                     CurrentAccount = ""
@@ -303,6 +305,8 @@ Partial Public Class LockboxValidationFile
                 vStreamWriter.Dispose()
                 vFileStream.Dispose()
                 Return True
+                End Using
+                End Using
             Catch ex As Exception
                 ' Any failure while building or writing is reported through erMsg and a False
                 ' result instead of an exception.
