@@ -56,13 +56,15 @@ Partial Public Class LockboxValidationFile
         MethodTimeLogger.Enter(method, "AR.Create Validation File", New Object() {outputPath, dsValidations, dsTransAccounts, bRemoveTAcctExtension, bIncludePrior, bIncludeCurrent, bIncludeAccount2, cnString, wsURLstr, cnType, erMsg}, False)
         Dim timer As Stopwatch = Stopwatch.StartNew()
         Try
+            Dim fs As System.IO.FileStream = Nothing
+            Dim sr As System.IO.StreamWriter = Nothing
             Try
                 Dim calData As CaliberData.Data
                 calData = New CaliberData.Data(cnString, wsURLstr, cnType)
 
                 'open the file and write out the transactions
-                Dim fs As New System.IO.FileStream(outputPath, System.IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
-                Dim sr As New System.IO.StreamWriter(fs)
+                fs = New System.IO.FileStream(outputPath, System.IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
+                sr = New System.IO.StreamWriter(fs)
 
                 Dim sSQL As String = ""
                 Dim CompanyCode As String = ""
@@ -194,6 +196,8 @@ Partial Public Class LockboxValidationFile
                 erMsg = ex.Message
                 Return False
             Finally
+                If sr IsNot Nothing Then sr.Dispose()
+                If fs IsNot Nothing Then fs.Dispose()
             End Try
             Return True
         Catch timedEx As Exception
