@@ -230,6 +230,10 @@ Partial Public Class LockboxValidationFile
             erMsg = ex.Message
             Return False
         Finally
+            If sw1 IsNot Nothing Then sw1.Close()
+            If fs1 IsNot Nothing Then fs1.Close()
+            If sw IsNot Nothing Then sw.Close()
+            If fs IsNot Nothing Then fs.Close()
         End Try
 
         Return True
