@@ -19,12 +19,14 @@ Partial Public Class LockboxValidationFile
 
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "AR.Create Validation File", New Object() {outputPath, dsValidations, dsTransAccounts, bRemoveTAcctExtension, bIncludePrior, bIncludeCurrent, bIncludeAccount2, cnString, wsURLStr, cnType, erMsg}, False)
         Dim swTimer As Stopwatch = Stopwatch.StartNew()
+        Dim fs As FileStream = Nothing
+        Dim sw As StreamWriter = Nothing
         Try
             Try
                 Dim clsLocal As New CaliberData.Data(cnString, wsURLStr, cnType)
                 ' FileMode.Create replaces any existing file at outputPath.
-                Dim fs As New FileStream(outputPath, FileMode.Create, FileAccess.ReadWrite)
-                Dim sw As New StreamWriter(fs)
+                fs = New FileStream(outputPath, FileMode.Create, FileAccess.ReadWrite)
+                sw = New StreamWriter(fs)
                 Dim sSql As String = ""
                 Dim sPayleaseMgmtCoID As String = ""
 
@@ -455,6 +457,9 @@ Partial Public Class LockboxValidationFile
                 ' rather than as exceptions.
                 erMsg = ex.Message
                 Return False
+            Finally
+                If sw IsNot Nothing Then sw.Dispose()
+                If fs IsNot Nothing Then fs.Dispose()
             End Try
 
             Return True
