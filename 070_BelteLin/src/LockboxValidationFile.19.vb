@@ -32,13 +32,14 @@ Partial Public Class LockboxValidationFile
 
         Dim sw As Stopwatch = Stopwatch.StartNew()
         Try
+        Dim sFile As IO.FileStream = Nothing
+        Dim s As StreamWriter = Nothing
         Try
             Dim cn As New Data(cnString, wsURLStr, cnType)
-            Dim sFile As IO.FileStream
             ' FileMode.Create creates the file or truncates an existing one before the management
             ' company query runs, so a failed query still leaves an emptied file at outputPath.
             sFile = New FileStream(outputPath, FileMode.Create, FileAccess.ReadWrite)
-            Dim s As New StreamWriter(sFile)
+            s = New StreamWriter(sFile)
             Dim strSQL As String = ""
             Dim val As String = ""
             strSQL = "SELECT PayleaseMgmtCoID from MgmtCoSettings"
@@ -398,7 +399,11 @@ Partial Public Class LockboxValidationFile
             erMsg = Ex.Message
             Return False
         Finally
-
+            If s IsNot Nothing Then
+                s.Dispose()
+            ElseIf sFile IsNot Nothing Then
+                sFile.Dispose()
+            End If
         End Try
         Return True
         Catch exLog As Exception
