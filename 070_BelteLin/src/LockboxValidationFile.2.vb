@@ -12,13 +12,15 @@ Partial Public Class LockboxValidationFile
     <Time("AR.Create Validation File")>
     Private Function OutputLockboxFileCabStyleMultipleOption(ByVal outputPath As String, ByRef dsValidations As DataSet, ByRef dsTransAccounts As DataSet, ByVal bRemoveTAcctExtension As Boolean, ByVal bIncludePrior As Boolean, ByVal bIncludeCurrent As Boolean, ByVal cnString As String, ByVal wsURL As String, ByVal cnType As AlmeVo.Enums.ConnectionTypes, ByVal bIncludeBothOwners As Boolean, ByVal bIncludeNineDigit As Boolean, ByVal bIncludeTenDigit As Boolean, ByRef erMsg As String) As Boolean
 
+        Dim fStream As FileStream = Nothing
+        Dim sWriter As StreamWriter = Nothing
         Try
 
             Dim data As New CaliberData.Data(cnString, wsURL, cnType)
             ' FileMode.Create replaces any existing file at outputPath before the header lookup
             ' runs.
-            Dim fStream As New FileStream(outputPath, FileMode.Create, FileAccess.ReadWrite)
-            Dim sWriter As New StreamWriter(CType(fStream, Stream))
+            fStream = New FileStream(outputPath, FileMode.Create, FileAccess.ReadWrite)
+            sWriter = New StreamWriter(CType(fStream, Stream))
             Dim sSQL As String = ""
             Dim thirdVal As String = ""
             sSQL = "SELECT MgmtCoID FROM Banks WHERE BankID = " & AlmeVo.xNullFunctions.iNull(mBankID, 1)
@@ -273,7 +275,8 @@ Partial Public Class LockboxValidationFile
             erMsg = ex.Message
             Return False
         Finally
-
+            If sWriter IsNot Nothing Then sWriter.Dispose()
+            If fStream IsNot Nothing Then fStream.Dispose()
         End Try
 
         Return True
