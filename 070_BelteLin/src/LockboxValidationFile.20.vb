@@ -22,14 +22,14 @@ Partial Public Class LockboxValidationFile
         MethodTimeLogger.Enter(currentMethod, "AR.Create Validation File", New Object() {outputPath, STOPFileoutputPath, dsValidations, dsTransAccounts, bRemoveTAcctExtension, bIncludePrior, bIncludeCurrent, bIncludeAccount2, cnString, wsURLStr, cnType, erMsg}, False)
         Dim methodStopwatch As Stopwatch = Stopwatch.StartNew()
         Try
+            Dim fsValidationFile As System.IO.FileStream = Nothing
+            Dim swValidationFile As System.IO.StreamWriter = Nothing
+
+            Dim fsStopFile As System.IO.FileStream = Nothing
+            Dim swStopFile As System.IO.StreamWriter = Nothing
             Try
                 ' Instantiate the Data object.
                 Dim oData As New CaliberData.Data(cnString, wsURLStr, cnType)
-                Dim fsValidationFile As System.IO.FileStream
-                Dim swValidationFile As System.IO.StreamWriter
-
-                Dim fsStopFile As System.IO.FileStream
-                Dim swStopFile As System.IO.StreamWriter
                 Dim iStopFileCount As Integer = 0
 
                 ' Open the file that we will write to based on the name passed in above.
@@ -51,6 +51,10 @@ Partial Public Class LockboxValidationFile
                 ' format.
                 strSQL = "SELECT MgmtCoID FROM Banks WHERE BankID = " & xNullFunctions.iNull(mBankID, 1, True)
                 If oData.SelectScalarString(strSQL, retVal, erMsg) = False Then
+                    DisposeQuietly(swValidationFile)
+                    DisposeQuietly(fsValidationFile)
+                    DisposeQuietly(swStopFile)
+                    DisposeQuietly(fsStopFile)
                     Return False
                 End If
 
@@ -375,6 +379,10 @@ Partial Public Class LockboxValidationFile
                 ' Any failure inside the inner block becomes a False return with the exception's
                 ' message. It is not logged as a fault.
                 erMsg = ex.Message
+                DisposeQuietly(swValidationFile)
+                DisposeQuietly(fsValidationFile)
+                DisposeQuietly(swStopFile)
+                DisposeQuietly(fsStopFile)
                 Return False
             End Try
 
@@ -392,5 +400,13 @@ Partial Public Class LockboxValidationFile
             MethodTimeLogger.Log(currentMethod, methodStopwatch.ElapsedMilliseconds, "AR.Create Validation File")
         End Try
     End Function
+
+    Private Sub DisposeQuietly(ByVal item As IDisposable)
+        If item Is Nothing Then Return
+        Try
+            item.Dispose()
+        Catch
+        End Try
+    End Sub
 
 End Class
