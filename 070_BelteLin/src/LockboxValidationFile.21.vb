@@ -47,6 +47,8 @@ Partial Public Class LockboxValidationFile
             ' when SelectScalarString reports an error.
             strSql = "SELECT MgmtCoID FROM Banks WHERE BankID = " & xNullFunctions.iNull(mBankID, 1)
             If Not dConn.SelectScalarString(strSql, MgmtCoID, erMsg) Then
+                sw.Close()
+                sws.Close()
                 Return False
             End If
 
