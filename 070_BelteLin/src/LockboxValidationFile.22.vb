@@ -25,18 +25,22 @@ Partial Public Class LockboxValidationFile
         Dim methodTimer As Stopwatch = Stopwatch.StartNew()
         Try
             Dim returnVal As Boolean
+            Dim OutputFile As System.IO.FileStream = Nothing
+            Dim sW As StreamWriter = Nothing
+            Dim STOPOutputFile As System.IO.FileStream = Nothing
+            Dim sWSTOP As StreamWriter = Nothing
             Try
                 Dim validations As New Data(cnString, wsURLStr, cnType)
 
                 ' FileMode.Create truncates any existing file at this path, so a rerun replaces
                 ' the previous validation file rather than appending to it.
-                Dim OutputFile As New System.IO.FileStream(outputPath, FileMode.Create, FileAccess.ReadWrite)
-                Dim sW As New StreamWriter(OutputFile)
+                OutputFile = New System.IO.FileStream(outputPath, FileMode.Create, FileAccess.ReadWrite)
+                sW = New StreamWriter(OutputFile)
 
                 ' The stop file is created up front as well, so it exists after the run even when
                 ' no account is on hold.
-                Dim STOPOutputFile As New System.IO.FileStream(STOPFileoutputPath, FileMode.Create, FileAccess.ReadWrite)
-                Dim sWSTOP As New StreamWriter(STOPOutputFile)
+                STOPOutputFile = New System.IO.FileStream(STOPFileoutputPath, FileMode.Create, FileAccess.ReadWrite)
+                sWSTOP = New StreamWriter(STOPOutputFile)
 
                 Dim sSQL As String = ""
                 Dim strValue As String = ""
@@ -506,6 +510,10 @@ Partial Public Class LockboxValidationFile
                 erMsg = ex.Message
                 returnVal = False
             Finally
+                DisposeLockboxOutput(sW)
+                DisposeLockboxOutput(OutputFile)
+                DisposeLockboxOutput(sWSTOP)
+                DisposeLockboxOutput(STOPOutputFile)
 
             End Try
 
@@ -522,4 +530,12 @@ Partial Public Class LockboxValidationFile
         End Try
 
     End Function
+
+    Private Sub DisposeLockboxOutput(ByVal obj As IDisposable)
+        If obj Is Nothing Then Return
+        Try
+            obj.Dispose()
+        Catch
+        End Try
+    End Sub
 End Class
