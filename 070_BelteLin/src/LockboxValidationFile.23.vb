@@ -16,9 +16,9 @@ Partial Public Class LockboxValidationFile
         Dim stwLog As Stopwatch = Stopwatch.StartNew
         Try
             Dim cData As CaliberData.Data = Nothing
-            Dim fs As FileStream
+            Dim fs As FileStream = Nothing
             Dim sw As StreamWriter
-            Dim fsStop As FileStream
+            Dim fsStop As FileStream = Nothing
             Dim swStop As StreamWriter
             Dim sCommand As String
             Dim stBankCode As String = ""
@@ -298,6 +298,8 @@ Partial Public Class LockboxValidationFile
                 ' Any failure after the connection is created is reported through erMsg and a
                 ' False result.
                 erMsg = ex.Message
+                If fs IsNot Nothing Then fs.Dispose()
+                If fsStop IsNot Nothing Then fsStop.Dispose()
                 Return False
             Finally
 
