@@ -29,6 +29,10 @@ Partial Public Class LockboxValidationFile
 
         Try
             Dim tmpCn As CaliberData.Data = Nothing
+            Dim oFileStreamVLF As IO.FileStream = Nothing
+            Dim oStreamWriterVLF As IO.StreamWriter = Nothing
+            Dim oFileStreamSTOP As IO.FileStream = Nothing
+            Dim oStreamWriterSTOP As IO.StreamWriter = Nothing
 
             Try
                 'setup connection
@@ -37,10 +41,10 @@ Partial Public Class LockboxValidationFile
 
                 'setup files
                 '__________________________
-                Dim oFileStreamVLF As IO.FileStream = New IO.FileStream(outputPath, IO.FileMode.Create, IO.FileAccess.ReadWrite)
-                Dim oStreamWriterVLF As IO.StreamWriter = New IO.StreamWriter(oFileStreamVLF)
-                Dim oFileStreamSTOP As IO.FileStream = New IO.FileStream(STOPFileoutputPath, IO.FileMode.Create, IO.FileAccess.ReadWrite)
-                Dim oStreamWriterSTOP As IO.StreamWriter = New IO.StreamWriter(oFileStreamSTOP)
+                oFileStreamVLF = New IO.FileStream(outputPath, IO.FileMode.Create, IO.FileAccess.ReadWrite)
+                oStreamWriterVLF = New IO.StreamWriter(oFileStreamVLF)
+                oFileStreamSTOP = New IO.FileStream(STOPFileoutputPath, IO.FileMode.Create, IO.FileAccess.ReadWrite)
+                oStreamWriterSTOP = New IO.StreamWriter(oFileStreamSTOP)
 
                 'setup variables
                 '__________________
@@ -251,6 +255,10 @@ Partial Public Class LockboxValidationFile
                 erMsg = ex.Message
                 Return False
             Finally
+                If oStreamWriterVLF IsNot Nothing Then oStreamWriterVLF.Dispose()
+                If oFileStreamVLF IsNot Nothing Then oFileStreamVLF.Dispose()
+                If oStreamWriterSTOP IsNot Nothing Then oStreamWriterSTOP.Dispose()
+                If oFileStreamSTOP IsNot Nothing Then oFileStreamSTOP.Dispose()
             End Try
 
             Return True
