@@ -33,15 +33,19 @@ Partial Public Class LockboxValidationFile
         ' id to STOPFileoutputPath. It expects "Clients" and "PCGT" tables in dsValidations and a
         ' "TA" table in dsTransAccounts. Any exception puts its message in erMsg and returns
         ' False. An empty Clients table still leaves two empty files and returns True.
+        Dim fs As System.IO.FileStream = Nothing
+        Dim m_writer As System.IO.StreamWriter = Nothing
+        Dim fs2 As System.IO.FileStream = Nothing
+        Dim m_writer2 As System.IO.StreamWriter = Nothing
         Try
 
             Dim cnData As New CaliberData.Data(cnString, wsURLStr, cnType)
             ' FileMode.Create replaces any existing file at the path. Both files are created
             ' before the lookup and before any client row is read.
-            Dim fs As System.IO.FileStream = New System.IO.FileStream(outputPath, IO.FileMode.Create, IO.FileAccess.ReadWrite)
-            Dim m_writer As System.IO.StreamWriter = New System.IO.StreamWriter(fs)
-            Dim fs2 As System.IO.FileStream = New System.IO.FileStream(STOPFileoutputPath, IO.FileMode.Create, IO.FileAccess.ReadWrite)
-            Dim m_writer2 As System.IO.StreamWriter = New System.IO.StreamWriter(fs2)
+            fs = New System.IO.FileStream(outputPath, IO.FileMode.Create, IO.FileAccess.ReadWrite)
+            m_writer = New System.IO.StreamWriter(fs)
+            fs2 = New System.IO.FileStream(STOPFileoutputPath, IO.FileMode.Create, IO.FileAccess.ReadWrite)
+            m_writer2 = New System.IO.StreamWriter(fs2)
 
             Dim qry As String = ""
             Dim parentCode As String = ""
@@ -842,12 +846,24 @@ Partial Public Class LockboxValidationFile
             erMsg = ex.Message
             Return False
         Finally
-
+            CloseLockboxWriter(m_writer, fs)
+            CloseLockboxWriter(m_writer2, fs2)
         End Try
 
         ' True means both files were written, flushed and closed.
         Return True
     End Function
+
+    Private Sub CloseLockboxWriter(ByVal writer As System.IO.StreamWriter, ByVal stream As System.IO.FileStream)
+        Try
+            If writer IsNot Nothing Then writer.Close()
+        Catch
+        End Try
+        Try
+            If stream IsNot Nothing Then stream.Close()
+        Catch
+        End Try
+    End Sub
 
 #End Region
 
