@@ -32,21 +32,26 @@ Partial Public Class LockboxValidationFile
 
 #End Region
 
+            Dim pdFileStream As FileStream = Nothing
+            Dim pdStreamWriter As StreamWriter = Nothing
+            Dim STOPFileStream As FileStream = Nothing
+            Dim STOPStreamWriter As StreamWriter = Nothing
+
             Try
 
                 Dim cb As New CaliberData.Data(cnString, wsURLStr, cnType)
 
                 ' FileMode.Create truncates any existing file at outputPath, and the same applies
                 ' to the STOP file below.
-                Dim pdFileStream As FileStream = New FileStream(outputPath, FileMode.Create, FileAccess.ReadWrite)
+                pdFileStream = New FileStream(outputPath, FileMode.Create, FileAccess.ReadWrite)
 
-                Dim pdStreamWriter As StreamWriter = New StreamWriter(pdFileStream)
+                pdStreamWriter = New StreamWriter(pdFileStream)
 
 
                 'PAYMENT STOP FILE 
-                Dim STOPFileStream As FileStream = New FileStream(STOPFileoutputPath, FileMode.Create, FileAccess.ReadWrite)
+                STOPFileStream = New FileStream(STOPFileoutputPath, FileMode.Create, FileAccess.ReadWrite)
 
-                Dim STOPStreamWriter As StreamWriter = New StreamWriter(STOPFileStream)
+                STOPStreamWriter = New StreamWriter(STOPFileStream)
 
                 'get customer number
                 Dim sql As String = "", customerNo As String = ""
@@ -144,7 +149,7 @@ Partial Public Class LockboxValidationFile
 
                     ' SystemTAcctID is appended with no separator, so "1001" and "2" give "10012".
                     ' The same combined value is used in both files and in the duplicate check.
-                    Dim accountNo As String = xNullFunctions.sNull(dr.Item("AccountNumber"), 0) & IIf(PayMethodT = "", "", PayMethodT)
+                    Dim accountNo As String = xNullFunctions.sNull(dr.Item("AccountNumber"), 0) & IIf(PayMethodT = "" OrElse bRemoveTAcctExtension, "", PayMethodT)
 
                     Dim pStr As String = xNullFunctions.sNull(dr.Item("PriorAccountNumber"), 0)
                     ' When prior numbers are excluded, the prior column is blank and no prior
@@ -242,7 +247,10 @@ Partial Public Class LockboxValidationFile
                 erMsg = ex.Message
                 Return False
             Finally
-
+                If pdStreamWriter IsNot Nothing Then pdStreamWriter.Dispose()
+                If pdFileStream IsNot Nothing Then pdFileStream.Dispose()
+                If STOPStreamWriter IsNot Nothing Then STOPStreamWriter.Dispose()
+                If STOPFileStream IsNot Nothing Then STOPFileStream.Dispose()
             End Try
 
             Return True
