@@ -38,11 +38,11 @@ Partial Public Class LockboxValidationFile
         Dim methodTimer As Stopwatch = Stopwatch.StartNew()
 
         Try
+            Dim sw As FileStream = Nothing
+            Dim writer As StreamWriter = Nothing
             Try
                 Dim cnData As New Data(cnString, wsURL, cnType)
 
-                Dim sw As FileStream
-                Dim writer As StreamWriter
                 Dim sSql As String = ""
                 Dim sMgmtID As String = ""
 
@@ -379,7 +379,8 @@ Partial Public Class LockboxValidationFile
                 erMsg = ex.Message
                 Return False
             Finally
-
+                If writer IsNot Nothing Then writer.Dispose()
+                If sw IsNot Nothing Then sw.Dispose()
             End Try
 
             ' Reached only when every client was written and the file was closed.
