@@ -29,8 +29,8 @@ Partial Public Class LockboxValidationFile
         Try
             Const FIELD_SEP As String = ","
 
-            Dim fs As System.IO.FileStream
-            Dim sr As System.IO.StreamWriter
+            Dim fs As System.IO.FileStream = Nothing
+            Dim sr As System.IO.StreamWriter = Nothing
 
             Dim lngClientID As Integer
             Dim strAccount1 As String
@@ -271,6 +271,8 @@ Partial Public Class LockboxValidationFile
                 erMsg = ex.Message
                 Return False
             Finally
+                If sr IsNot Nothing Then sr.Dispose()
+                If fs IsNot Nothing Then fs.Dispose()
             End Try
 
             Return True
