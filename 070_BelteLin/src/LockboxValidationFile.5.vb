@@ -33,14 +33,16 @@ Partial Public Class LockboxValidationFile
         LoggingService.MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "AR.Create Validation File", New Object() {outputPath, dsValidations, dsTransAccounts, bRemoveTAcctExtension, bIncludePrior, bIncludeCurrent, bIncludeAccount2, cnString, wsURL, cnType, erMsg}, False)
         Dim t As Stopwatch = Stopwatch.StartNew()
         Try
+            Dim fsStream As FileStream = Nothing
+            Dim swStream As StreamWriter = Nothing
             Try
 
                 Dim caliberDB As New CaliberData.Data(cnString, wsURL, cnType)
 
                 ' FileMode.Create replaces any existing file at outputPath, so the file is already
                 ' empty on disk before the bank lookup below can fail.
-                Dim fsStream As New FileStream(outputPath, FileMode.Create, FileAccess.ReadWrite)
-                Dim swStream As New StreamWriter(fsStream)
+                fsStream = New FileStream(outputPath, FileMode.Create, FileAccess.ReadWrite)
+                swStream = New StreamWriter(fsStream)
 
                 Dim sLockBoxID As String = ""
                 Dim sAccountNumber As String = ""
@@ -466,7 +468,8 @@ Partial Public Class LockboxValidationFile
                 Return False
 
             Finally
-
+                If swStream IsNot Nothing Then swStream.Dispose()
+                If fsStream IsNot Nothing Then fsStream.Dispose()
             End Try
 
             Return True
