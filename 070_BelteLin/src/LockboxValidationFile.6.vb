@@ -18,10 +18,10 @@ Partial Public Class LockboxValidationFile
 
         Try
 
+            Dim fs2 As IO.FileStream = Nothing
+            Dim sw As IO.StreamWriter = Nothing
             Try
                 Dim cn As New CaliberData.Data(cnString, wsURL, cnType)
-                Dim fs2 As IO.FileStream
-                Dim sw As IO.StreamWriter
                 Dim sSQL As String
                 Dim clientname As String
                 Dim ClientRow As DataRow
@@ -102,7 +102,7 @@ Partial Public Class LockboxValidationFile
                         lockboxID = xNullFunctions.sNull(ClientRow("LockBoxID"), 0, True)
                         ' The last matching group row wins and replaces the client's own
                         ' LockBoxID. If there are no matching rows, the client-level code stays.
-                        SetAtGroupRows = dsValidations.Tables("PCGT").Select("SetAtGroup = 1 AND ClientID = " & xNullFunctions.iNull(ClientRow("ClientID"), 0, True) & " AND GroupID = " & xNullFunctions.iNull(ClientRow("GroupID"), 0, True) & " AND TAcctID = " & xNullFunctions.iNull(ClientAccountNumbers.Item(ClientAccountNumbers.IndexOf(CA)), 0, True))
+                        SetAtGroupRows = dsValidations.Tables("PCGT").Select("SetAtGroup = 1 AND ClientID = " & xNullFunctions.iNull(ClientRow("ClientID"), 0, True) & " AND GroupID = " & xNullFunctions.iNull(ClientRow("GroupID"), 0, True) & " AND TAcctID = " & xNullFunctions.iNull(If(ClientAccountNumbers.IndexOf(CA) >= 1 AndAlso ClientAccountNumbers.IndexOf(CA) <= ClientAccountTAcctIDs.Count, ClientAccountTAcctIDs(ClientAccountNumbers.IndexOf(CA) - 1), CObj(0)), 0, True))
                         For Each row1 In SetAtGroupRows
                             lockboxID = xNullFunctions.sNull(row1("LockboxCode"), 0, True)
                         Next
@@ -171,7 +171,11 @@ Partial Public Class LockboxValidationFile
                 erMsg = ex.Message
                 Return False
             Finally
-
+                If sw IsNot Nothing Then
+                    sw.Dispose()
+                ElseIf fs2 IsNot Nothing Then
+                    fs2.Dispose()
+                End If
             End Try
 
             Return True
