@@ -23,12 +23,14 @@ Partial Public Class LockboxValidationFile
         MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "AR.Create Validation File", New Object() {outputPath, dsValidations, dsTransAccounts, bIncludePrior, bIncludeCurrent, bIncludeAccount2, cnString, wsURL, cnType, erMsg}, False)
         Dim lStopwatch As Stopwatch = Stopwatch.StartNew()
         Try
+            Dim FS As FileStream = Nothing
+            Dim SW As StreamWriter = Nothing
             Try
                 Dim CD As New CaliberData.Data(cnString, wsURL, cnType)
                 ' FileMode.Create replaces any existing file at outputPath before the MgmtCoID
                 ' lookup runs, so a failed lookup still leaves this file replaced.
-                Dim FS As New FileStream(outputPath, FileMode.Create, FileAccess.ReadWrite)
-                Dim SW As New StreamWriter(FS)
+                FS = New FileStream(outputPath, FileMode.Create, FileAccess.ReadWrite)
+                SW = New StreamWriter(FS)
                 Dim sco As String = ""
                 Dim ssql As String = ""
                 ssql = "SELECT MgmtCoID FROM Banks WHERE BankID = " & xNullFunctions.iNull(mBankID, 1, True)
@@ -318,6 +320,8 @@ Partial Public Class LockboxValidationFile
                 erMsg = ex.Message
                 Return False
             Finally
+                If SW IsNot Nothing Then SW.Dispose()
+                If FS IsNot Nothing Then FS.Dispose()
             End Try
 
 
