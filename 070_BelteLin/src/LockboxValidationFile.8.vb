@@ -13,12 +13,12 @@ Partial Public Class LockboxValidationFile
                                               "AR.Create Validation File", New Object() {outputPath, dsValidations, dsTransAccounts, bIncludePrior, bIncludeCurrent, bIncludeAccount2, cnString, wsURL, cnType, erMsg}, False)
         Dim sw As Stopwatch = Stopwatch.StartNew()
         Try
+            Dim input_stream As System.IO.FileStream = Nothing
+            Dim input_writer As System.IO.StreamWriter = Nothing
             Try
 
                 Dim data As New CaliberData.Data(cnString, wsURL, cnType)
 
-                Dim input_stream As System.IO.FileStream
-                Dim input_writer As System.IO.StreamWriter
                 ' FileMode.Create replaces any existing file at outputPath. The file is opened
                 ' before the bank lookup, so a failed lookup still leaves it truncated.
                 input_stream = New System.IO.FileStream(outputPath, System.IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
@@ -246,6 +246,8 @@ Partial Public Class LockboxValidationFile
                 erMsg = ex.Message
                 Return False
             Finally
+                If input_writer IsNot Nothing Then input_writer.Dispose()
+                If input_stream IsNot Nothing Then input_stream.Dispose()
 
             End Try
 
