@@ -28,8 +28,8 @@ Partial Public Class LockboxValidationFile
 		Dim bListAgain As Boolean
 		Dim fBatchContent As String
 		Dim fileContent As String
-		Dim enc As StreamWriter
-		Dim fsOut As FileStream
+		Dim enc As StreamWriter = Nothing
+		Dim fsOut As FileStream = Nothing
 		Dim sSQL As String
 		Dim PPBIAPISettings As Common_Objects.PPBIAPISetting
 		Dim BankID As Integer
@@ -348,6 +348,8 @@ Partial Public Class LockboxValidationFile
 			erMsg &= ex.Message
 			Return False
 		Finally
+			If enc IsNot Nothing Then enc.Dispose()
+			If fsOut IsNot Nothing Then fsOut.Dispose()
 
 		End Try
 
