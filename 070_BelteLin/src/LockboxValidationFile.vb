@@ -363,11 +363,11 @@ Partial Public Class LockboxValidationFile
                         Dim sSetting As String = ""
                         Dim sSettingError As String = ""
                         caliber.GetSettingValue("UsePayleaseValidationOriginal", sSetting, sSettingError)
-                        ' Any non-empty setting value, even "0" or "False", switches to the
-                        ' Style1 writer. Only a missing or empty value keeps the writer with
-                        ' the secondary resident ID.
+                        ' A non-empty setting value of "True" or "1" keeps the writer with the
+                        ' secondary resident ID. Any other non-empty value switches to the
+                        ' Style1 writer. A missing or empty value keeps the original writer.
                         If sSetting <> "" Then
-                            UsePayleaseValidationOriginal = False
+                            UsePayleaseValidationOriginal = (String.Equals(sSetting.Trim(), "True", StringComparison.OrdinalIgnoreCase) OrElse sSetting.Trim() = "1")
                         End If
                         If UsePayleaseValidationOriginal Then
                             If Not OutputLockboxPayleaseStyleWithSecondaryResidentID(outputPath, ds, dsAccount, RemoveTacctExtension, IncludePrior, IncludeCurrent, IncludeAccount2, caliber.ConnectionString, caliber.URL, caliber.ConnectionType, erMsg) Then
