@@ -223,6 +223,7 @@ Public Class MutualPay
 
                     '! Mutual Pay returns a list of companies.
                     Dim mpClients As List(Of MPClient) = JsonConvert.DeserializeObject(responseReader.ReadToEnd(), GetType(List(Of MPClient)))
+                    resp.Close()
 
                     AddLog(String.Format("{0} companies retrieved from MutualPay", mpClients.Count))
                     AddLog("Processing Caliber clients")
@@ -277,6 +278,7 @@ Public Class MutualPay
 
                                             '! Mutual Pay returns the details of the current company.
                                             Dim jsonProps As List(Of JSONProps) = BuildJSONList(responseReader)
+                                            resp.Close()
 
                                             AddLog("Creating batch (Endpoint = /batches).")
                                             req = WebRequest.Create(String.Concat(mMutualPayURL, "/batches"))
@@ -290,6 +292,7 @@ Public Class MutualPay
 
                                             'Create a Mutual Pay batch
                                             jsonProps = BuildJSONList(responseReader)
+                                            resp.Close()
                                             ' Because the last "id" in the flattened response
                                             ' wins, a nested "id" after the top-level one would
                                             ' be taken as the batch ID.
@@ -394,6 +397,7 @@ Public Class MutualPay
 
                                     '! Mutual Pay returns the details of the current company.
                                     Dim companyIDList As List(Of JSONProps) = BuildJSONList(responseReader)
+                                    resp.Close()
                                 End If
                             End If
                             AddLog("MutualPay payment created from Caliber payment.")
@@ -416,6 +420,7 @@ Public Class MutualPay
                             responseReader = New StreamReader(respStrm)
 
                             Dim companyIDList As List(Of JSONProps) = BuildJSONList(responseReader)
+                            resp.Close()
 
                             AddLog(String.Format("Batch ID {0} published.", batchID))
 
@@ -460,7 +465,7 @@ Public Class MutualPay
     ''' Saves the token under the "CYRATIA" key with an expiration 200 years after the time of
     ''' saving.
     ''' </summary>
-    Private Function SaveCachedToken(ByVal erMsg As String, token As String) As Boolean
+    Private Function SaveCachedToken(ByRef erMsg As String, token As String) As Boolean
         AddLog("Saving cached token in Caliber 'SaveApPartnerProviderToken'.")
 
         'Calculate the expiration date for the current available MutualPay API token. 
@@ -667,6 +672,7 @@ Public Class MutualPay
 
                     '! Mutual Pay returns a list of companies.
                     Dim mpClients As List(Of MPClient) = JsonConvert.DeserializeObject(responseReader.ReadToEnd(), GetType(List(Of MPClient)))
+                    resp.Close()
 
                     ' Companies are fetched once per run, and every account below is matched
                     ' against this same list.
@@ -753,6 +759,7 @@ Public Class MutualPay
 
                                             '! Mutual Pay returns the details of the current company.
                                             Dim jsonProps As List(Of JSONProps) = BuildJSONList(responseReader)
+                                            resp.Close()
 
                                             '**********************************************************************************************************************************************************************************
                                             'Create/Create an open batch for the current MutualPay ID. In addition, save the batchID for later use in creating the transaction and publish the batch. 
@@ -769,6 +776,7 @@ Public Class MutualPay
 
                                             'Create a Mutual Pay batch
                                             jsonProps = BuildJSONList(responseReader)
+                                            resp.Close()
                                             ' Because the last "id" in the flattened response
                                             ' wins, an "id" inside a nested object that comes
                                             ' after the top-level one would be taken as the
@@ -906,6 +914,7 @@ Public Class MutualPay
 
                                     ' ####### Mutual Pay returns the details of the current company. #######
                                     Dim companyIDList As List(Of JSONProps) = BuildJSONList(responseReader)
+                                    resp.Close()
                                 End If
                             End If
                             If mutualPayID.Equals(0) Then
@@ -952,6 +961,7 @@ Public Class MutualPay
 
                             ' ####### Mutual Pay returns the details of the current company. #######
                             Dim companyIDList As List(Of JSONProps) = BuildJSONList(responseReader)
+                            resp.Close()
 
                             AddLog("Updating payments in Caliber")
                             ' Payments are marked only after the publish call has returned,
@@ -1004,7 +1014,7 @@ Public Class MutualPay
 
         Dim token As String
         Try
-            Dim json = String.Format("{{""username"": ""{0}"", ""password"": ""{1}""}}", uname, pword)
+            Dim json = JsonConvert.SerializeObject(New Dictionary(Of String, String) From {{"username", uname}, {"password", pword}})
             Dim response As String
 
             Using wc As New WebClient()
