@@ -57,6 +57,7 @@ Public Class OutputQueuedCoupons
         'initialize 
         erMsg = ""
         dsInfo = New DataSet
+        mArClients.Clear()
 
         ' The month and day are not zero-padded, so MgmtCoID 12 on March 7 gives the folder
         ' "12_3-7-yyyy".
@@ -79,8 +80,8 @@ Public Class OutputQueuedCoupons
             Return (False, erMsg, folderPath)
           Else
             For Each dr In dsInfo.Tables("CO").Rows
-              ' A null ClientID counts as 0. mArClients is a field and is never cleared, so IDs
-              ' from an earlier call on the same instance stay in it.
+              ' A null ClientID counts as 0. mArClients is a field and is cleared at the start of
+              ' each call.
               If Not mArClients.Contains(iNull(dr("ClientID"), 0, True)) Then
                 mArClients.Add(iNull(dr("ClientID"), 0, True))
               End If
@@ -104,6 +105,7 @@ Public Class OutputQueuedCoupons
           fileStream = Nothing
           'For Each client object - get all their coupons
           For Each dr In dsInfo.Tables("CO").Rows
+            If iNull(dr("ClientID"), 0, True) <> ClientID Then Continue For
             intFreq = iNull(dr("Frequency"), 0, True)
             dRow = Nothing
             ' Only the first matching Clients row is used. When the client is not in the eligible
@@ -129,8 +131,8 @@ Public Class OutputQueuedCoupons
               sbOutputQueue.Add(ClientBillingRecord)
             End If
 
-            ' This runs for every row, including rows skipped above, so the rows get the numbers
-            ' -1, -2, -3 and so on for this client.
+            ' This runs for every row of this client, including rows skipped above, so the rows
+            ' get the numbers -1, -2, -3 and so on for this client.
             iLastNumb -= 1
           Next
 
