@@ -60,7 +60,7 @@ Public Class PositivePayFileGeneration
 	''' </summary>
 	Public Function RunQUAVENOPositivePayCleanup(cnstr As String, cntype As Enums.ConnectionTypes, wsURL As String, lastrundate As Date, ByRef erMsg As String) As Boolean
 		Try
-			Dim DT As Data
+			Dim DT As Data = Nothing
 			Try
 				DT = New Data(cnstr, wsURL, cntype)
 
@@ -70,6 +70,8 @@ Public Class PositivePayFileGeneration
 			Catch ex As Exception
                 erMsg = ex.message
                 Return False
+			Finally
+				If DT IsNot Nothing Then DT.Dispose()
 			End Try
 
 			Return True
@@ -308,14 +310,18 @@ nextentry:
 			Dim fout As IO.FileStream = Nothing
 			Dim sw As IO.StreamWriter = Nothing
 			Dim localDT As Data = Nothing
+			Dim cfgDT As Data = Nothing
 			Dim PositivePayConfig As New Integrations.Banking.PositivePay()
 
 			' A failed config lookup is ignored. The default config has no FileExtension, so the
 			' extension rules below decide the name.
 			Try
-				PositivePayConfig = GetPositvePayFileConfig(mOutputType, New Data(cnString, wsURLStr, cnType))
+				cfgDT = New Data(cnString, wsURLStr, cnType)
+				PositivePayConfig = GetPositvePayFileConfig(mOutputType, cfgDT)
 			Catch ex As Exception
 
+			Finally
+				If cfgDT IsNot Nothing Then cfgDT.Dispose()
 			End Try
 
             Try
@@ -479,6 +485,7 @@ nextentry:
                 Catch ex As Exception
 
                 End Try
+                If localDT IsNot Nothing Then localDT.Dispose()
             End Try
 
             Return True
@@ -690,7 +697,7 @@ nextentry:
                     bankAccountNumber = dr("BankAccountNumber").ToString()
                 End If
 
-                If Not dr("CheckDate") Is Nothing Then
+                If Not IsDBNull(dr("CheckDate")) Then
                     checkDate = Date.Parse(dr("CheckDate"))
                 End If
 
@@ -698,13 +705,13 @@ nextentry:
                     checkNumber = dr("CheckNumber").ToString()
                 End If
 
-                If Not dr("amount") Is Nothing Then
+                If Not IsDBNull(dr("amount")) Then
                     amount = Decimal.Parse(dr("Amount"))
                 End If
 
                 ' Any Voided text other than "False" marks the row void and uses the configured
                 ' VoidText.
-                If Not dr("Voided") Is Nothing AndAlso dr("Voided").ToString() <> "False" Then
+                If Not IsDBNull(dr("Voided")) AndAlso dr("Voided").ToString() <> "False" Then
                     isVoid.Value = True
                     isVoid.TrueString = positivePay.VoidText
                 End If
@@ -792,8 +799,8 @@ nextentry:
 				fv.Add(xNullFunctions.dblQNull(IIf(xNullFunctions.bNull(dr("Voided")), "V", "")))	'Void
 
 				Dim complete As String = ""
-				For Each f As String In fv
-					complete = complete & f & IIf(fv.IndexOf(f) < fv.Count - 1, ",", "")
+				For i As Integer = 0 To fv.Count - 1
+					complete = complete & CStr(fv(i)) & IIf(i < fv.Count - 1, ",", "")
 				Next
 				sw.WriteLine(complete)
 
@@ -957,7 +964,7 @@ nextentry:
 				ds = ds & xNullFunctions.sNull(dr("CheckNumber")) & ","	'Check #
 
 				'Check Total.
-				ds = ds & FormatNumber(xNullFunctions.decNull(dr("Amount")), 2) & ","	'Amt
+				ds = ds & FormatNumber(xNullFunctions.decNull(dr("Amount")), 2, GroupDigits:=TriState.False) & ","	'Amt
 
 				'Check Date.
 				dateStr = xNullFunctions.dNull(dr("CheckDate"))
