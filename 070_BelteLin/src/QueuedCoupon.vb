@@ -156,13 +156,18 @@ Public Class QueuedCoupon
 
         Try
             ' Moves EndDate to one day before the same day of the next month. For example, the 1st
-            ' of March becomes the 31st of March. The field itself changes, so each call to Save
-            ' shifts it again.
+            ' of March becomes the 31st of March. Only the value sent is shifted; the field keeps
+            ' its value, so each call to Save shifts from the same date.
+            Dim origEndDate As Date = mEndDate
             mEndDate = mEndDate.AddMonths(1).AddDays(-1)
 
             Dim params() As OleDb.OleDbParameter
 
-            params = LoadDBParams()
+            Try
+                params = LoadDBParams()
+            Finally
+                mEndDate = origEndDate
+            End Try
             If Not Common_Objects.Globals.DT.ExecuteSP("[SaveQueuedCoupon]", params, erMsg) Then Return False
             ' This relies on @NewID being added last in LoadDBParams.
             mID = params(params.Length - 1).Value
