@@ -94,7 +94,7 @@ Public Class DatePicker
                 Dim calPoint As Point
                 ' Near the right edge of the screen, the calendar is aligned to this control's
                 ' right side, otherwise to its left, and always sits just below it.
-                If Me.PointToScreen(Me.Location).X + 240 > Screen.GetWorkingArea(Me.PointToScreen(Me.Location)).Width Then
+                If Me.PointToScreen(Point.Empty).X + 240 > Screen.GetWorkingArea(Me.PointToScreen(Point.Empty)).Right Then
                     calPoint = New Point(Me.Width - fCal.Width, Me.Height)
                 Else
                     calPoint = New Point(0, Me.Height)
@@ -123,6 +123,7 @@ Public Class DatePicker
         If Not fCal Is Nothing Then
             Try
                 fCal.Hide()
+                Me.BeginInvoke(New MethodInvoker(AddressOf fCal.Dispose))
             Catch ex As NullReferenceException
 
             Catch ioe As InvalidOperationException
@@ -139,6 +140,7 @@ Public Class DatePicker
         If Not fCal Is Nothing Then
             Try
                 fCal.Hide()
+                Me.BeginInvoke(New MethodInvoker(AddressOf fCal.Dispose))
             Catch npe As NullReferenceException
 
             Catch ioe As InvalidOperationException
