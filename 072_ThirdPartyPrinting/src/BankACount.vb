@@ -24,6 +24,9 @@ Public Class BankACount
 
                 Dim sqlSelectCmd As String = "SELECT StatusURL FROM ThirdPartyPrinters WHERE Name = 'Bank-A-Count'"
                 Globals.DT.SelectScalarString(sqlSelectCmd, mApiURL, errMsg)
+                If mApiURL = "" Then
+                    Throw New ThirdPartyPrinterException("Unable to load the printer service URL. " & errMsg)
+                End If
             End If
             Return mApiURL
         End Get
@@ -193,9 +196,9 @@ Public Class BankACount
             Using client As New HttpClient
                 Try
 
-                    Dim request As New HttpRequestMessage(HttpMethod.Post, provider.ApiURL & "NewOrder")
+                    Using request As New HttpRequestMessage(HttpMethod.Post, provider.ApiURL & "NewOrder")
 
-                    Dim content = New MultipartFormDataContent()
+                    Using content As New MultipartFormDataContent()
                     content.Add(New StreamContent(File.OpenRead(mDataFile)), "DataFile", New FileInfo(mDataFile).Name)
 
                     content.Add(New StringContent(mDevKey), "DevKey")
@@ -207,7 +210,6 @@ Public Class BankACount
                     content.Add(New StringContent(mProofOrder), "ProofOrder")
                     request.Content = content
                     Dim response = client.SendAsync(request).Result
-                    response.EnsureSuccessStatusCode()
                     Dim responseBody = response.Content.ReadAsStringAsync().Result
                     If Not response.IsSuccessStatusCode Then
 
@@ -222,6 +224,8 @@ Public Class BankACount
                     End If
                     Me.Response = res
                     Return
+                    End Using
+                    End Using
                 Catch ex As Exception
 
                     Throw New HttpRequestException("There was an error submitting your order to the printer: " & ex.Message)
