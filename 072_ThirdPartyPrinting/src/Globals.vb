@@ -56,8 +56,9 @@ Module Globals
     End Sub
 
     Public Function ZipTheseFiles(destZipFile As String, files As List(Of String), ByRef erMsg As String) As Boolean
+        Dim zip As ICSharpCode.SharpZipLib.Zip.ZipFile = Nothing
         Try
-            Dim zip As ICSharpCode.SharpZipLib.Zip.ZipFile = ICSharpCode.SharpZipLib.Zip.ZipFile.Create(destZipFile)
+            zip = ICSharpCode.SharpZipLib.Zip.ZipFile.Create(destZipFile)
 
 
             zip.BeginUpdate()
@@ -75,6 +76,7 @@ Module Globals
             Return True
         Catch ex As Exception
             erMsg = ex.ToString
+            If zip IsNot Nothing Then zip.Close()
             Return False
         End Try
     End Function
