@@ -449,7 +449,7 @@ Public Class HoaMailers
         End Function
 
         Private Function AddDQ(value As String) As String
-            Return """" & value & """"
+            Return """" & If(value, "").Replace("""", """""") & """"
         End Function
 
         Private Sub PutFileAsync(putUrl As String, filePath As String)
@@ -465,12 +465,15 @@ Public Class HoaMailers
                 webStream.Write(ff, 0, ff.Length)
                 requestWriter.Flush()
                 request.ContentLength = webStream.Length
-                Dim putStream As Stream = request.GetRequestStream()
-                webStream.WriteTo(putStream)
+                Using putStream As Stream = request.GetRequestStream()
+                    webStream.WriteTo(putStream)
+                End Using
                 webStream.Close()
-                Dim putResponse As HttpWebResponse = request.GetResponse()
-                Dim putResponseReader As StreamReader = New StreamReader(putResponse.GetResponseStream())
-                If putResponse.StatusCode <> HttpStatusCode.OK Then Throw New Exception(putResponseReader.ReadToEnd())
+                Using putResponse As HttpWebResponse = request.GetResponse()
+                    Using putResponseReader As StreamReader = New StreamReader(putResponse.GetResponseStream())
+                        If putResponse.StatusCode <> HttpStatusCode.OK Then Throw New Exception(putResponseReader.ReadToEnd())
+                    End Using
+                End Using
 
 
             Catch ex As Exception
