@@ -212,11 +212,14 @@ Public Class LetterStream : Inherits Provider
             reqStream = vreq.GetRequestStream()
 
             lT.WriteTo(reqStream)
+            reqStream.Close()
             lT.Close()
 
             resp = DirectCast(vreq.GetResponse(), HttpWebResponse)
             Dim sr As IO.StreamReader = New IO.StreamReader(resp.GetResponseStream())
             strRes = sr.ReadToEnd()
+            sr.Close()
+            resp.Close()
 
             Dim lj As New LetterStream.JobStatus(strRes)
             Status = lj.Status
@@ -283,11 +286,14 @@ Public Class LetterStream : Inherits Provider
             reqStream = vreq.GetRequestStream()
 
             lT.WriteTo(reqStream)
+            reqStream.Close()
             lT.Close()
 
             resp = DirectCast(vreq.GetResponse(), HttpWebResponse)
             Dim sr As IO.StreamReader = New IO.StreamReader(resp.GetResponseStream())
             strRes = sr.ReadToEnd()
+            sr.Close()
+            resp.Close()
 
             jobStatuses = New LetterStream.JobStatuses(strRes)
 
@@ -390,6 +396,10 @@ Public Class LetterStream : Inherits Provider
 #End Region
 
 #Region " functions "
+        Private Shared Function CsvEscape(ByVal value As String) As String
+            If value Is Nothing Then Return ""
+            Return value.Replace("""", """""")
+        End Function
         Private Function GenerateFileStream() As Boolean
             Try
                 Dim sUniqueID As String = Guid.NewGuid().ToString()
@@ -419,20 +429,20 @@ Public Class LetterStream : Inherits Provider
                     If l_strCSVContents <> "" Then l_strCSVContents &= vbCrLf
                     l_strCSVContents &= """" & ld.UniqueDocID & ""","
                     l_strCSVContents &= """" & ld.PDFFilename.Substring(ld.PDFFilename.LastIndexOf("\") + 1) & ""","
-                    l_strCSVContents &= """" & ld.RecipientName1 & ""","
-                    l_strCSVContents &= """" & ld.RecipientName2 & ""","
-                    l_strCSVContents &= """" & ld.RecipientAddr1 & ""","
-                    l_strCSVContents &= """" & ld.RecipientAddr2 & ""","
-                    l_strCSVContents &= """" & ld.RecipientCity & ""","
-                    l_strCSVContents &= """" & ld.RecipientState & ""","
-                    l_strCSVContents &= """" & ld.RecipientZip & ""","
-                    l_strCSVContents &= """" & ld.SenderName1 & ""","
-                    l_strCSVContents &= """" & ld.SenderName2 & ""","
-                    l_strCSVContents &= """" & ld.SenderAddr1 & ""","
-                    l_strCSVContents &= """" & ld.SenderAddr2 & ""","
-                    l_strCSVContents &= """" & ld.SenderCity & ""","
-                    l_strCSVContents &= """" & ld.SenderState & ""","
-                    l_strCSVContents &= """" & ld.SenderZip & ""","
+                    l_strCSVContents &= """" & CsvEscape(ld.RecipientName1) & ""","
+                    l_strCSVContents &= """" & CsvEscape(ld.RecipientName2) & ""","
+                    l_strCSVContents &= """" & CsvEscape(ld.RecipientAddr1) & ""","
+                    l_strCSVContents &= """" & CsvEscape(ld.RecipientAddr2) & ""","
+                    l_strCSVContents &= """" & CsvEscape(ld.RecipientCity) & ""","
+                    l_strCSVContents &= """" & CsvEscape(ld.RecipientState) & ""","
+                    l_strCSVContents &= """" & CsvEscape(ld.RecipientZip) & ""","
+                    l_strCSVContents &= """" & CsvEscape(ld.SenderName1) & ""","
+                    l_strCSVContents &= """" & CsvEscape(ld.SenderName2) & ""","
+                    l_strCSVContents &= """" & CsvEscape(ld.SenderAddr1) & ""","
+                    l_strCSVContents &= """" & CsvEscape(ld.SenderAddr2) & ""","
+                    l_strCSVContents &= """" & CsvEscape(ld.SenderCity) & ""","
+                    l_strCSVContents &= """" & CsvEscape(ld.SenderState) & ""","
+                    l_strCSVContents &= """" & CsvEscape(ld.SenderZip) & ""","
                     l_strCSVContents &= """" & ld.PageCount & ""","
                     l_strCSVContents &= """" & ld.MailType & ""","
                     l_strCSVContents &= """" & ld.CoverSheet & ""","
@@ -475,12 +485,13 @@ Public Class LetterStream : Inherits Provider
                 Return False
 
             Catch ex As Exception
+                mErrorMessage = ex.Message
                 Return False
             End Try
         End Function
         Public Function PostOrder(ai As LetterStream.AccountInformation, ByRef po As PrintOrder) As Boolean
             Try
-                GenerateFileStream()
+                If Not GenerateFileStream() Then Return False
 
 
                 Dim hash As String = ""
@@ -505,7 +516,7 @@ Public Class LetterStream : Inherits Provider
                             content.Headers.ContentType = New System.Net.Http.Headers.MediaTypeHeaderValue("application/octet-stream")
                             form.Add(content, "multi_file", IO.Path.GetFileName(PostUrl))
 
-                            Dim response = httpclient.PostAsync(Provider.URL, form).Result
+                            Dim response = httpclient.PostAsync(New Functions().GetProvider(po.PrinterID).URL, form).Result
 
                             Dim responseString As String = response.Content.ReadAsStringAsync.Result
                             mResponseString = responseString
@@ -655,6 +666,7 @@ Public Class LetterStream : Inherits Provider
                     End Select
                 Next
             Catch ex As Exception
+                Throw
             End Try
         End Sub
 #End Region
@@ -692,7 +704,7 @@ Public Class LetterStream : Inherits Provider
                 For Each xnode As System.Xml.XmlNode In xRoot.ChildNodes
                     Select Case xnode.Name
                         Case "job"
-                            For Each xnodeJob As Object In xnode.ChildNodes
+                            For Each xnodeJob As XmlNode In xnode.Attributes.Cast(Of XmlNode)().Concat(xnode.ChildNodes.Cast(Of XmlNode)())
                                 With xnodeJob
                                     Select Case .Name
                                         Case "id" : mID = .InnerText
@@ -708,6 +720,7 @@ Public Class LetterStream : Inherits Provider
                     End Select
                 Next
             Catch ex As Exception
+                Throw
             End Try
         End Sub
 
@@ -822,7 +835,7 @@ Public Class LetterStream : Inherits Provider
                             Dim js As New LetterStream.JobStatus
                             js.MessageID = messageID
                             js.MessageType = messageType
-                            For Each xnodeJob As Object In xnode.ChildNodes
+                            For Each xnodeJob As XmlNode In xnode.Attributes.Cast(Of XmlNode)().Concat(xnode.ChildNodes.Cast(Of XmlNode)())
                                 With xnodeJob
                                     Select Case .Name
                                         Case "id" : js.ID = .InnerText
