@@ -51,7 +51,7 @@ Public Class OptimalOutsource
                 a = Nothing
 
             Catch ex As Exception
-
+                Throw
             End Try
         End Sub
 
@@ -296,12 +296,12 @@ Public Class OptimalOutsource
             Dim sMailing As String
 
             Try
-                GenerateFileStream()
+                If Not GenerateFileStream() Then Return False
                 Dim oGuid As Guid = Guid.NewGuid()
                 Dim sGuid = oGuid.ToString()
                 Dim boundary As String = Guid.NewGuid.ToString().Replace("-", String.Empty)
                 sMailing = IIf(CType(po.Order, OptimalOutsource.Order).MailType = "certified", ThirdPartyPrinting.OptimalOutsource.oo_certMail, ThirdPartyPrinting.OptimalOutsource.oo_genMail)
-                Dim httpRequest As System.Net.HttpWebRequest = WebRequest.Create(Provider.URL & sMailing)
+                Dim httpRequest As System.Net.HttpWebRequest = WebRequest.Create(New Functions().GetProvider(Enums.PrintingProviders.OptimalOutsource).URL & sMailing)
                 httpRequest.ContentType = "multipart/form-data; boundary=" & boundary
                 httpRequest.Method = "POST"
                 httpRequest.UserAgent = "Caliber.Desktop/5.0"
@@ -324,7 +324,7 @@ Public Class OptimalOutsource
 
                 'color_printing=1/0
                 writer.Write("Content-Disposition: form-data; name=""{0}""{1}{2}", "color_printing", sCRLF, sCRLF)
-                writer.Write(oOutsourceOrder.ColorPrinting)
+                writer.Write(If(oOutsourceOrder.ColorPrinting, "1", "0"))
                 writer.Write(sCRLF)
                 writer.Write("--" & boundary & sCRLF)
 
@@ -369,11 +369,17 @@ Public Class OptimalOutsource
                 oStream = httpRequest.GetRequestStream()
                 requestStream.WriteTo(oStream)
                 requestStream.Close()
+                oStream.Close()
 
                 httpResponse = httpRequest.GetResponse()
-                Dim reader As New StreamReader(httpResponse.GetResponseStream)
-                jsonResponse = reader.ReadToEnd()
+                Using reader As New StreamReader(httpResponse.GetResponseStream)
+                    jsonResponse = reader.ReadToEnd()
+                End Using
                 Dim r As New OptimalOutsource.Response(jsonResponse)
+                If String.IsNullOrEmpty(r.OrderNumber) Then
+                    mErrorMessage = If(String.IsNullOrEmpty(r.description), jsonResponse, r.description)
+                    Return False
+                End If
                 Try
                     With po
                         .OrderAccepted = True
@@ -387,6 +393,9 @@ Public Class OptimalOutsource
             Catch ex As Exception
                 mErrorMessage = ex.Message
                 Return False
+            Finally
+                If oStream IsNot Nothing Then oStream.Close()
+                If httpResponse IsNot Nothing Then httpResponse.Close()
             End Try
 
             Return True
@@ -409,7 +418,7 @@ Public Class OptimalOutsource
                     Dim sURL = ThirdPartyPrinting.OptimalOutsource.oo_statement
                     If eType = Assignment.PrintJobTypes.Coupons Then sURL = ThirdPartyPrinting.OptimalOutsource.oo_coupon
 
-                    Dim httpRequest As HttpWebRequest = WebRequest.Create(Provider.URL & sURL)
+                    Dim httpRequest As HttpWebRequest = WebRequest.Create(New Functions().GetProvider(Enums.PrintingProviders.OptimalOutsource).URL & sURL)
                     httpRequest.ContentType = "multipart/form-data; boundary=" & boundary
                     httpRequest.Method = "POST"
                     Using memStream As New IO.MemoryStream
@@ -444,12 +453,21 @@ Public Class OptimalOutsource
                             httpRequest.ContentLength = memStream.Length
 
                             oStream = httpRequest.GetRequestStream()
-                            memStream.WriteTo(oStream)
+                            Try
+                                memStream.WriteTo(oStream)
+                            Finally
+                                oStream.Close()
+                            End Try
                             memStream.Close()
 
                             httpResponse = httpRequest.GetResponse()
-                            Dim reader As New StreamReader(httpResponse.GetResponseStream())
-                            jsonResponse = reader.ReadToEnd()
+                            Try
+                                Using reader As New StreamReader(httpResponse.GetResponseStream())
+                                    jsonResponse = reader.ReadToEnd()
+                                End Using
+                            Finally
+                                httpResponse.Close()
+                            End Try
                             Dim r As New OptimalOutsource.Response(jsonResponse)
                             Try
                                 With po
