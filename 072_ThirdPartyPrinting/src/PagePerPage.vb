@@ -758,6 +758,7 @@ Public Class PagePerPage
         Public Sub New(a As Assignment)
             Dim c As New PagePerPage.Company
             c.name = a.Provider.AccountInfo.Name
+            mCompany = c
         End Sub
 
 
@@ -936,7 +937,7 @@ Public Class PagePerPage
 
             ' Client setup
             Try
-                Request = DirectCast(WebRequest.Create(Provider.URL), HttpWebRequest)
+                Request = DirectCast(WebRequest.Create(New PagePerPage().ApiURL), HttpWebRequest)
                 Request.ContentType = "application/json"
                 Request.Method = "POST"
             Catch ex As Exception
@@ -945,31 +946,34 @@ Public Class PagePerPage
             End Try
 
             Try
-                Dim s As New StreamWriter(Request.GetRequestStream())
-                s.Write(json)
-                s.Close()
+                Using s As New StreamWriter(Request.GetRequestStream())
+                    s.Write(json)
+                End Using
             Catch ex As Exception
                 OrderErrorMessage = "Unable to get request stream - " & ex.Message
                 Return False
             End Try
 
+            Dim MyWebResponse As HttpWebResponse = Nothing
             Try
-                Dim MyWebResponse As HttpWebResponse
                 MyWebResponse = DirectCast(Request.GetResponse(), HttpWebResponse)
-                ResponseStream = Request.GetResponse().GetResponseStream()
+                ResponseStream = MyWebResponse.GetResponseStream()
             Catch ex As Exception
+                If MyWebResponse IsNot Nothing Then MyWebResponse.Close()
                 OrderErrorMessage = "Unable to get response stream - " & ex.Message
                 Return False
             End Try
 
             Try
-                Dim s As New StreamReader(ResponseStream)
-                returnStr = s.ReadToEnd()
-                s.Close()
+                Using s As New StreamReader(ResponseStream)
+                    returnStr = s.ReadToEnd()
+                End Using
                 ResponseStream.Close()
             Catch ex As Exception
                 OrderErrorMessage = "Unable to read response - " & ex.Message
                 Return False
+            Finally
+                MyWebResponse.Close()
             End Try
 
             ' The service can answer with an error page instead of JSON. A body containing
@@ -980,6 +984,12 @@ Public Class PagePerPage
                 OrderErrorMessage = returnStr
                 Return False
             Else
+                Try
+                    If New JavaScriptSerializer().Deserialize(Of OrderResponse)(returnStr) Is Nothing Then Throw New FormatException("Empty order response")
+                Catch ex As Exception
+                    OrderErrorMessage = "Unable to parse response - " & ex.Message
+                    Return False
+                End Try
                 Response = New OrderResponse(returnStr)
                 Return True
             End If
