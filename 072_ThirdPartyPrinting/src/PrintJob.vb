@@ -9,9 +9,8 @@ Imports SharedObjects
 ''' </summary>
 Public Class PrintJob
     ''' <summary>
-    ''' This list lives as long as the PrintJob and is never cleared here. Every PrintThis call on
-    ''' the same instance adds its files to the collections left by earlier calls, and the posting
-    ''' loop walks all of them.
+    ''' This list lives as long as the PrintJob. Every PrintThis call clears it first, so the
+    ''' posting loop walks only the collections built from that call's files.
     ''' </summary>
     Private ClientFileCollections As List(Of ClientFileCollection) = New List(Of ClientFileCollection)
 
@@ -49,6 +48,7 @@ Public Class PrintJob
         Dim A As Assignment = New Functions().GetAssignmentFromJobType(PrintJobType)
         Dim Responsible As Common_Objects.Employee  = GetEmployeeAdditionalInfo(SharedObjects.Globals.gUsr.RefID)
         eMsg = ""
+        ClientFileCollections.Clear()
 
         If A IsNot Nothing Then
 
@@ -107,10 +107,10 @@ Public Class PrintJob
                         Dim LS As LetterStream = New LetterStream
                         LS.LoadAccountInformation()
                         Dim AccountInfo As LetterStream.AccountInformation = LS.AccountInfo
-                        ' "hh" is the 12-hour clock and the name stops at the minute. Two orders
-                        ' for the same client code in the same minute, or at 2:05 and 14:05 on the
-                        ' same day, get the same file name.
-                        Dim postFix As String = Format(Now, "yyyyMMdd_hhmm")
+                        ' "HH" is the 24-hour clock and the name runs to the second, so two
+                        ' orders for the same client code share a file name only when made in
+                        ' the same second.
+                        Dim postFix As String = Format(Now, "yyyyMMdd_HHmmss")
                         po.Order = New LetterStream.Order(cfc.ClientCode & "_" & postFix & ".csv")
                         Dim Order As LetterStream.Order = po.Order
 
@@ -194,6 +194,8 @@ Public Class PrintJob
                                 Return False
                             End If
                         Catch ex As Exception
+                            eMsg = "This print order failed for the following reason:  " & ex.Message
+                            Return False
                         End Try
 
                     Case AlmeVo.Enums.PrintingProviders.OptimalOutsource
@@ -378,7 +380,7 @@ Public Class PrintJob
                         Next
 
                         If Order.PostOrder(AccountInfo, po) Then
-                            po.Save(eMsg)
+                            If Not po.Save(eMsg) Then Return False
                         Else
                             eMsg = "This print order failed for the following reason:  " & Order.ReturnMessage
                             Return False
@@ -512,6 +514,7 @@ Public Class PrintJob
     Public Function PrintThis(pa As Assignment, PrintJobType As Assignment.PrintJobTypes, files As List(Of ClientFile), bStampAndMerge As Boolean, options As List(Of ProviderOption), user As Usr, ByRef MergedPDFPath As String, ByRef eMsg As String) As Boolean
         Dim Responsible As Common_Objects.Employee  = GetEmployeeAdditionalInfo(SharedObjects.Globals.gUsr.RefID)
         eMsg = ""
+        ClientFileCollections.Clear()
 
         If pa IsNot Nothing Then
 
@@ -614,7 +617,7 @@ Public Class PrintJob
                             pdf.CoverSheet = IIf(xNullFunctions.bNull(GetOption(pa.ProviderOptions, "cover sheet")), "Y", "N")
                             ' Single-page documents are always sent as simplex.
                             pdf.Duplex = IIf(xNullFunctions.bNull(GetOption(pa.ProviderOptions, "duplex")) And pages > 1, "Y", "N")
-                            pdf.Ink = IIf(xNullFunctions.bNull(GetOption(pa.ProviderOptions, "colored ink")), "Y", "N")
+                            pdf.Ink = IIf(xNullFunctions.bNull(GetOption(pa.ProviderOptions, "colored ink")), "C", "B")
                             ' Sends the upper-cased first letter of the paper option ("white"
                             ' gives "W"). An empty or missing option throws here, because
                             ' Substring(0, 1) needs one character.
@@ -634,6 +637,8 @@ Public Class PrintJob
                                 Return False
                             End If
                         Catch ex As Exception
+                            eMsg = "This print order failed for the following reason:  " & ex.Message
+                            Return False
                         End Try
 
                     Case AlmeVo.Enums.PrintingProviders.OptimalOutsource
@@ -879,6 +884,11 @@ Public Class PrintJob
             Return False
         End If
 
+        If pa Is Nothing Then
+            erMsg = "Unable to find a 3rd-Party printer for this print job type."
+            Return False
+        End If
+
         Dim hm = New HoaMailers()
         hm.LoadAccountInformation()
         Dim ccAIHM = CType(hm.AccountInfo, HoaMailers.AccountInformation)
@@ -933,7 +943,7 @@ Public Class PrintJob
 
     ''' <summary>
     ''' Unlike the HOAMailers upload, exceptions here reach the caller instead of becoming False.
-    ''' Only a null or empty path returns False.
+    ''' Only a null or empty path, or a job type with no assignment, returns False.
     ''' </summary>
     Public Function TransmitFilePagePerPage(eJobType As Assignment.PrintJobTypes,
                                             sFilePath As String,
@@ -950,6 +960,11 @@ Public Class PrintJob
         Dim pa = New Functions().GetAssignmentFromJobType(eJobType)
 
         ' setup the order
+        If pa Is Nothing Then
+            erMsg = "Unable to find a 3rd-Party printer for this print job type."
+            Return False
+        End If
+
         Dim ppp = New PagePerPage()
 
         Dim po = New PrintOrder()
@@ -1002,6 +1017,11 @@ Public Class PrintJob
         Dim pa = New Functions().GetAssignmentFromJobType(eJobType)
 
         ' setup the order
+        If pa Is Nothing Then
+            erMsg = "Unable to find a 3rd-Party printer for this print job type."
+            Return False
+        End If
+
         Dim bac = New BankACount()
 
         Dim po = New PrintOrder()
@@ -1086,14 +1106,14 @@ Public Class PrintJob
         Dim Str As String = ""
 
         Str = "EXEC TPP_GetReturnAddress_SouthData " & xNullFunctions.iNull(raOption) & ", " & xNullFunctions.iNull(ClientID)
-        DT.SelectFill(Str, "RA", DS, Err)
-
-        For Each ra As DataRow In DS.Tables("RA").Rows
-            raLine1 = xNullFunctions.sNull(ra("RALine1"))
-            raLine2 = xNullFunctions.sNull(ra("RALine2"))
-            raLine3 = xNullFunctions.sNull(ra("RALine3"))
-            raLine4 = xNullFunctions.sNull(ra("RALine4"))
-        Next
+        If DT.SelectFill(Str, "RA", DS, Err) Then
+            For Each ra As DataRow In DS.Tables("RA").Rows
+                raLine1 = xNullFunctions.sNull(ra("RALine1"))
+                raLine2 = xNullFunctions.sNull(ra("RALine2"))
+                raLine3 = xNullFunctions.sNull(ra("RALine3"))
+                raLine4 = xNullFunctions.sNull(ra("RALine4"))
+            Next
+        End If
     End Sub
 
     ''' <summary>
