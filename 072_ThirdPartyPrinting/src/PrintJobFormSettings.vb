@@ -193,8 +193,11 @@ Public Class PrintJobFormSettings
             Dim fs As System.IO.FileStream = New System.IO.FileStream(file, System.IO.FileMode.Open)
             Dim bf As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
 
-            sm = CType(bf.Deserialize(fs), PrintJobFormSettings)
-            fs.Close()
+            Try
+                sm = CType(bf.Deserialize(fs), PrintJobFormSettings)
+            Finally
+                fs.Close()
+            End Try
 
             ' Assigned to the field, not the property, so loading does not rewrite the file
             ' through the setter.
