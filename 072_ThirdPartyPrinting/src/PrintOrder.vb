@@ -275,9 +275,13 @@ Public Class PrintOrder
             ' The BLOB goes into ThirdPartyPrintOrders keyed by OrderID, so it needs the ID set
             ' above.
             If Not mOrderBLOB Is Nothing Then
-                Globals.DT.UploadObject(mOrderBLOB, "ThirdPartyPrintOrders", "OrderID", "OrderBLOB", mOrderID, eMsg)
+                Dim uploaded As Boolean = Globals.DT.UploadObject(mOrderBLOB, "ThirdPartyPrintOrders", "OrderID", "OrderBLOB", mOrderID, eMsg)
                 ms.Close()
                 ms.Dispose()
+                If Not uploaded Then
+                    MsgBox(eMsg, MsgBoxStyle.Exclamation, "Save Error")
+                    Return False
+                End If
             End If
 
             Return True
