@@ -10,7 +10,7 @@ Public MustInherit Class Provider
 
 	Public Overridable Property PrinterID() As Integer
 	Public Property Name() As String
-	Public Shared Property URL() As String
+	Public Property URL() As String
 	Public Property SignUpLink() As String
 	Public Overridable Property AccountInfo() As Object
 #End Region
@@ -21,9 +21,8 @@ Public MustInherit Class Provider
 	Public Sub New(ByVal dr As DataRow)
 		Me.PrinterID = xNullFunctions.iNull(dr("PrinterID"), , True)
 		Me.Name = xNullFunctions.sNull(dr("Name"), , True)
-		' URL is Shared, so building any provider from a row replaces the URL that every
-		' provider instance reads.
-		URL = xNullFunctions.sNull(dr("URL"), , True)
+		' Each provider keeps the URL from its own row.
+		Me.URL = xNullFunctions.sNull(dr("URL"), , True)
 		Me.SignUpLink = xNullFunctions.sNull(dr("SignUpLink"), , True)
 	End Sub
 
@@ -93,6 +92,7 @@ Public Class ProviderOption
 		Dim sSQL As String = ""
 		sSQL = "EXEC TPP_SaveAssignedOption " & xNullFunctions.iNull(AssignID, 1, True) & ", " & xNullFunctions.iNull(Me.OptionID, 1, True) & ", " & xNullFunctions.sNull(Me.Value, 1, True)
 		DT.ExecuteSQL(sSQL, eMsg, Nothing)
+		If eMsg <> "" Then Throw New Exception(eMsg)
 	End Sub
 End Class
 
