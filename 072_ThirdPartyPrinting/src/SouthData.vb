@@ -245,10 +245,10 @@ Public Class SouthData
            ''' or any exception.
            ''' </summary>
            Private Function GenerateFileStream() As Boolean
+               ' Fresh GUID names keep concurrent orders from sharing temp files.
+               Dim tempPDFFileName As String = gUnifiedUserSettingsPath & "temp\" & Guid.NewGuid.ToString & ".txt"
+               Dim tempZipFileName As String = gUnifiedUserSettingsPath & "temp\" & Guid.NewGuid.ToString & ".zip"
                Try
-                   ' Fresh GUID names keep concurrent orders from sharing temp files.
-                   Dim tempPDFFileName As String = gUnifiedUserSettingsPath & "temp\" & Guid.NewGuid.ToString & ".txt"
-                   Dim tempZipFileName As String = gUnifiedUserSettingsPath & "temp\" & Guid.NewGuid.ToString & ".zip"
                    Dim sRecordData As String = ""
                    Dim arFiles As New List(Of String)
                    ' The record file is listed ahead of every PDF.
@@ -292,7 +292,11 @@ Public Class SouthData
                    End If
                    Return False
                Catch ex As Exception
+                   mReturnMessage = ex.Message
                    Return False
+               Finally
+                   If File.Exists(tempPDFFileName) Then File.Delete(tempPDFFileName)
+                   If File.Exists(tempZipFileName) Then File.Delete(tempZipFileName)
                End Try
            End Function
 
@@ -503,22 +507,33 @@ Public Class SouthData
 
 #Region "New"
        Public Sub New()
-		SouthDataService = New WCF_Client.SmartConnectRepublic.SmartConnectClient
+		ReplaceService()
        End Sub
 	''' <summary>
 	''' Account settings load right away, using the PrinterID just read from the row.
 	''' </summary>
 	Public Sub New(ByVal dr As DataRow)
 		MyBase.New(dr)
-		SouthDataService = New WCF_Client.SmartConnectRepublic.SmartConnectClient
+		ReplaceService()
 		Call LoadAccountInformation()
 	End Sub
 	''' <summary>
 	''' Uses the given settings as they are, with no database read.
 	''' </summary>
 	Public Sub New(ByVal acctInfo As AccountInformation)
-		SouthDataService = New WCF_Client.SmartConnectRepublic.SmartConnectClient
+		ReplaceService()
 		MyBase.AccountInfo = acctInfo
+	End Sub
+
+	Private Shared Sub ReplaceService()
+		Dim oldService As WCF_Client.SmartConnectRepublic.SmartConnectClient = SouthDataService
+		SouthDataService = New WCF_Client.SmartConnectRepublic.SmartConnectClient
+		If oldService Is Nothing Then Return
+		Try
+			oldService.Close()
+		Catch
+			oldService.Abort()
+		End Try
 	End Sub
 #End Region
 
