@@ -186,9 +186,9 @@ Public Class frmAssignedOptions
                             Case "mail type"
                                 ' The combos are DropDownList style, so any selected item is one
                                 ' of the option's PossibleValues.
-                                d.Value = cboLSMailType.SelectedItem.ToString()
+                                If cboLSMailType.SelectedItem IsNot Nothing Then d.Value = cboLSMailType.SelectedItem.ToString()
                             Case "paper"
-                                d.Value = cboLSPaper.SelectedItem.ToString()
+                                If cboLSPaper.SelectedItem IsNot Nothing Then d.Value = cboLSPaper.SelectedItem.ToString()
                             Case "cover sheet"
                                 ' Check boxes store a Boolean while combos store a String, so
                                 ' Value holds mixed types. Load reads the Booleans back through
@@ -217,9 +217,9 @@ Public Class frmAssignedOptions
                     Case Enums.PrintingProviders.PagePerPage
                         Select Case d.Name.ToLower
                             Case "postage"
-                                d.Value = cboPPPPostage.SelectedItem.ToString()
+                                If cboPPPPostage.SelectedItem IsNot Nothing Then d.Value = cboPPPPostage.SelectedItem.ToString()
                             Case "paper color"
-                                d.Value = cboPPPPaperColor.SelectedItem.ToString()
+                                If cboPPPPaperColor.SelectedItem IsNot Nothing Then d.Value = cboPPPPaperColor.SelectedItem.ToString()
                             Case "colored ink"
                                 d.Value = chkPPPColorInk.Checked
                             Case "double-sided"
@@ -234,9 +234,9 @@ Public Class frmAssignedOptions
                     Case Enums.PrintingProviders.SouthData
                         Select Case d.Name.ToLower
                             Case "postage"
-                                d.Value = cboSDPostage.SelectedItem.ToString()
+                                If cboSDPostage.SelectedItem IsNot Nothing Then d.Value = cboSDPostage.SelectedItem.ToString()
                             Case "paper color"
-                                d.Value = cboSDPaperColor.SelectedItem.ToString()
+                                If cboSDPaperColor.SelectedItem IsNot Nothing Then d.Value = cboSDPaperColor.SelectedItem.ToString()
                             Case "colored ink"
                                 d.Value = chkSDColorInk.Checked
                             Case "double-sided"
