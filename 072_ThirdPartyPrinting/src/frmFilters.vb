@@ -159,11 +159,13 @@ Public Class frmFilters
         ' Deleted, inactive and training clients are left out. So are inactive printers and
         ' deleted employees below, so a saved choice of one of them cannot be restored.
         sql = "SELECT ClientName, ClientID FROM Clients WHERE IsDeleted = 0 AND InActive = 0 AND IsTrainingClient = 0 ORDER BY ClientName"
-        ' If a query fails, its list stays empty.
+        ' If a query fails, its list stays empty, the error is shown and Save is turned off.
         If Globals.DT.SelectFill(sql, "Clients", ds, err) Then
             For Each dr As DataRow In ds.Tables("Clients").Rows
                 clstClient.Items.Add(New ListItem(xNullFunctions.sNull(dr("ClientName")), xNullFunctions.iNull(dr("ClientID"))))
             Next
+        Else
+            ShowLoadError(err)
         End If
 
         ' A new DataSet for each query keeps tables from earlier queries out of it.
@@ -173,6 +175,8 @@ Public Class frmFilters
             For Each dr As DataRow In ds.Tables("JobTypes").Rows
                 clstJobType.Items.Add(New ListItem(xNullFunctions.sNull(dr("JobType")), xNullFunctions.iNull(dr("JobTypeID"))))
             Next
+        Else
+            ShowLoadError(err)
         End If
 
         ds = New DataSet
@@ -181,6 +185,8 @@ Public Class frmFilters
             For Each dr As DataRow In ds.Tables("Printers").Rows
                 clstPrinter.Items.Add(New ListItem(xNullFunctions.sNull(dr("Name")), xNullFunctions.iNull(dr("PrinterID")), xNullFunctions.sNull(dr("PossibleStatuses"))))
             Next
+        Else
+            ShowLoadError(err)
         End If
 
         ds = New DataSet
@@ -190,11 +196,18 @@ Public Class frmFilters
             For Each dr As DataRow In ds.Tables("Employees").Rows
                 clstEmployee.Items.Add(New ListItem(xNullFunctions.sNull(dr("Name")), xNullFunctions.iNull(dr("EmployeeID"))))
             Next
+        Else
+            ShowLoadError(err)
         End If
 
         ' The All Printers radio starts checked in the designer, so at first the list shows the
         ' statuses of every active printer.
         LoadStatuses(-1, True)
+    End Sub
+
+    Private Sub ShowLoadError(err As String)
+        MessageBox.Show(err, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        btnSave.Enabled = False
     End Sub
 
     ''' <summary>
