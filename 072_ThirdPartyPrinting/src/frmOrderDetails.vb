@@ -376,6 +376,7 @@ Public Class frmOrderDetails
                 lbl.Name = "lbl" & 0
 
                 pnlFiles.Controls.Add(lbl)
+                fileCount = 1
 
         End Select
         ' PositionFiles looks up pb0..pb(fileCount-1). With no files there is nothing to place.
@@ -469,8 +470,8 @@ Public Class frmOrderDetails
     End Sub
 
     ''' <summary>
-    ''' Shared by every file button. sender is not read, so the printer alone decides which file
-    ''' opens.
+    ''' Shared by every file button. Page-per-Page reads the sender's name to pick the clicked
+    ''' file; the other printers open their single file.
     ''' </summary>
     Private Sub pbFile_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim UserTempDirPath As String = Classes.UnifiedUserSettingsPath.gUnifiedUserSettingsPath
@@ -511,9 +512,9 @@ Public Class frmOrderDetails
 
             Case "Page-per-Page"
                 Dim ord As PagePerPage.Order = thisOrder
-                ' Page-per-Page file data arrives as a hex string, and only the first file is
-                ' opened.
-                Dim decodedFileBytes As Byte() = ConvertHexStringToByteArray(ord.files.ElementAtOrDefault(0).data)
+                ' Page-per-Page file data arrives as a hex string, and the file matching the
+                ' clicked button ("pb" & index) is opened.
+                Dim decodedFileBytes As Byte() = ConvertHexStringToByteArray(ord.files.ElementAtOrDefault(CInt(CType(sender, PictureBox).Name.Substring(2))).data)
                 If decodedFileBytes IsNot Nothing Then
                     Dim FilePath As String
 
@@ -586,7 +587,7 @@ Public Class frmOrderDetails
                 returnCode = New SouthData().GetOrderStatus(Nothing, xNullFunctions.sNull(row("Order Number")), statusMsg, ret)
             Case "HOAMailers"
                 ' HOAMailers has no status call, so the vendor's order page is opened instead.
-                Process.Start(lblLink.Text)
+                If lblLink.Text <> "" Then Process.Start(lblLink.Text)
                 Me.Cursor = Cursors.Default
                 Cursor.Show()
 
@@ -657,6 +658,7 @@ Public Class frmOrderDetails
             ' Right-aligns the caption to the 32 px icon, 35 px below its top. For example, text
             ' 20 px wide starts 12 px right of the icon's left edge.
             tmpLabel.Location = New Point(hSpacing + (32 - gr.MeasureString(tmpLabel.Text, tmpLabel.Font).Width), vspacing + 35)
+            gr.Dispose()
             tmpLabel.BringToFront()
             hSpacing += 48
 
@@ -705,7 +707,7 @@ Public Class frmOrderDetails
                 End If
             End If
         Catch ex As Exception
-
+            MsgBox("The file could not be opened.  The error was:  " & ex.Message, MsgBoxStyle.Exclamation, "File Error")
         End Try
 
     End Sub
