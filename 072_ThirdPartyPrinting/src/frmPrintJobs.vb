@@ -46,6 +46,8 @@ Public Class frmPrintJobs
         ' On failure mTable is not assigned. Load then sees Nothing and skips setting up the grid.
         If Globals.DT.SelectFill(strCmd, "Orders", ds, sError) Then
             mTable = ds.Tables("Orders")
+        Else
+            MsgBox("An error occurred while loading the print jobs.  The error was:  " & sError, MsgBoxStyle.Exclamation, "Print Jobs")
         End If
     End Sub
 
@@ -115,6 +117,10 @@ Public Class frmPrintJobs
     End Sub
 
     Private Sub tsbUpdateStatus_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles tsbUpdateStatus.ItemClick
+        If bwStatus IsNot Nothing AndAlso bwStatus.IsBusy Then
+            Exit Sub
+        End If
+
         ' The flag is cleared first so a cancel from an earlier run does not stop this one.
         bUserCancelled = False
 
@@ -127,7 +133,11 @@ Public Class frmPrintJobs
         ' The worker starts before fStatus is assigned. This is fine because ProgressChanged is
         ' raised on the UI thread, so it cannot run until this handler has returned and fStatus
         ' exists.
-        bwStatus.RunWorkerAsync()
+        Dim rows As New List(Of DataRow)
+        For i As Integer = 0 To gvMain.RowCount - 1
+            rows.Add(CType(gvMain.GetRow(i), System.Data.DataRowView).Row)
+        Next
+        bwStatus.RunWorkerAsync(rows)
 
         fStatus = New Common_Objects.frmStatus("Updating order status.", True, True, False)
         fStatus.Show()
@@ -145,6 +155,10 @@ Public Class frmPrintJobs
 
         r = New Reports.DXGridViewReport(New CaliberData.ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), gvMain, "Print Jobs", FilterString, 0)
         r.RunReport(sError)
+        If sError <> "" Then
+            MsgBox("An error occurred while generating the report.  The error was:  " & sError, MsgBoxStyle.Exclamation, "Print Jobs")
+            Exit Sub
+        End If
 
         rv = New Reports.frmReportViewer(r, False)
         rv.Show()
@@ -455,13 +469,15 @@ Public Class frmPrintJobs
     End Sub
 
     ''' <summary>
-    ''' Runs on the worker thread and walks gvMain's row handles, so only jobs passing the current
+    ''' Runs on the worker thread and walks the rows gvMain showed at the start, so only jobs passing the current
     ''' filter are refreshed. Page-per-Page rows are queried one at a time, LetterStream and
     ''' SouthData rows are collected for one batch call each, and Optimal Outsource, HOAMailers and
     ''' Bank-A-Count rows are skipped.
     ''' </summary>
     Private Sub bwStatus_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bwStatus.DoWork
         Dim ErrorList As New List(Of String)
+        Dim rows As List(Of DataRow) = CType(e.Argument, List(Of DataRow))
+        e.Result = ErrorList
         Dim iCount As Integer = 0
 
         Dim dOrdersSD As New List(Of DataRow)
@@ -477,12 +493,12 @@ Public Class frmPrintJobs
         '1st loop thru the print jobs
         '*look for SouthData jobs (accumulate the order numbers in an array, store each DataRow in the dOrdersSD list)
         '*look for LetterStream jobs (accumulate the order numbers in a comma-delim list, store each DataRow in the dOrdersLS list)
-        For i As Integer = 0 To gvMain.RowCount - 1
-            Dim dr = CType(gvMain.GetRow(i), System.Data.DataRowView).Row
+        For i As Integer = 0 To rows.Count - 1
+            Dim dr = rows(i)
 
             Try
                 iCount = iCount + 1
-                bwStatus.ReportProgress(0, "Updating order status (" & iCount & " of " & gvMain.RowCount & ")")
+                bwStatus.ReportProgress(0, "Updating order status (" & iCount & " of " & rows.Count & ")")
                 sError = ""
 
                 ' Cancellation is checked once per row. Exit Sub also skips both batch calls,
@@ -520,9 +536,7 @@ Public Class frmPrintJobs
                             ' On success the row and the database are updated at once, not at the
                             ' end of the run, so a later cancel or failure does not undo them.
                             If pp.GetOrderStatus(OrderObj, sNull(dr("OrderNumber")), strStatus, sError) Then
-                                dr("Status") = strStatus
-                                gvMain.BestFitColumns()
-                                AdjustColumnBestFit(gvMain)
+                                SetRowStatus(dr, strStatus)
 
                                 cmd = "UPDATE ThirdPartyPrintOrders SET Status = " & sNull(strStatus, 1) & " WHERE OrderID = " & iNull(OrderID, 1)
                                 Globals.DT.Update(cmd, sError)
@@ -586,9 +600,7 @@ Public Class frmPrintJobs
                                     If sNull(drL("OrderNumber")) = j.ID Then
                                         Dim cmd As String
 
-                                        drL("Status") = j.Status
-                                        gvMain.BestFitColumns()
-                                        AdjustColumnBestFit(gvMain)
+                                        SetRowStatus(drL, j.Status)
                                         cmd = "UPDATE ThirdPartyPrintOrders SET Status = " & sNull(j.Status, 1) & " WHERE OrderID = " & iNull(drL("OrderID"), 1)
                                         Globals.DT.Update(cmd, sError)
                                         Exit For
@@ -602,7 +614,7 @@ Public Class frmPrintJobs
                     ErrorList.Add("An error occurred while attempting to get the latest status of a batch of orders from LetterStream.  The error was:  " & sError)
                 End If
             Catch ex As Exception
-
+                ErrorList.Add("An error occurred while attempting to get the latest status of a batch of orders from LetterStream.  The error was:  " & ex.Message)
             End Try
         End If
 
@@ -635,9 +647,7 @@ Public Class frmPrintJobs
                                     If sNull(drSD("OrderNumber")) = sOrder.OrderNumber Then
                                         Dim cmd As String
 
-                                        drSD("Status") = sOrder.Status
-                                        gvMain.BestFitColumns()
-                                        AdjustColumnBestFit(gvMain)
+                                        SetRowStatus(drSD, sOrder.Status)
                                         cmd = "UPDATE ThirdPartyPrintOrders SET Status = " & sNull(sOrder.Status, 1) & " WHERE OrderID = " & iNull(drSD("OrderID"), 1)
                                         Globals.DT.Update(cmd, sError)
                                         Exit For
@@ -650,7 +660,7 @@ Public Class frmPrintJobs
                     ErrorList.Add("An error occurred while attempting to get the latest status of a batch of orders from SouthData.  The error was:  " & sError)
                 End If
             Catch ex As Exception
-
+                ErrorList.Add("An error occurred while attempting to get the latest status of a batch of orders from SouthData.  The error was:  " & ex.Message)
             End Try
         End If
     End Sub
@@ -659,9 +669,28 @@ Public Class frmPrintJobs
         fStatus.SetMessage(e.UserState)
     End Sub
 
+    Private Sub SetRowStatus(dr As DataRow, oStatus As Object)
+        If Me.InvokeRequired Then
+            Me.Invoke(New Action(Of DataRow, Object)(AddressOf SetRowStatus), dr, oStatus)
+            Return
+        End If
+        dr("Status") = oStatus
+        gvMain.BestFitColumns()
+        AdjustColumnBestFit(gvMain)
+    End Sub
+
     Private Sub bwStatus_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwStatus.RunWorkerCompleted
         If fStatus IsNot Nothing Then
             fStatus.Close()
+        End If
+
+        If e.Error IsNot Nothing Then
+            MsgBox("An error occurred while updating order status.  The error was:  " & e.Error.Message, MsgBoxStyle.Exclamation, "Update Status")
+        ElseIf Not e.Cancelled AndAlso e.Result IsNot Nothing Then
+            Dim ErrorList As List(Of String) = CType(e.Result, List(Of String))
+            If ErrorList.Count > 0 Then
+                MsgBox(String.Join(vbCrLf & vbCrLf, ErrorList.ToArray), MsgBoxStyle.Exclamation, "Update Status")
+            End If
         End If
     End Sub
 
