@@ -28,7 +28,8 @@ Partial Public Class frmThirdPartyPrinterSettings
         ' When the query fails nothing is loaded, and the combos stay empty or hold only earlier
         ' items.
         If Not DT.SelectFill(stmt, "Providers", ds, msg) Then
-
+            MsgBox("The printing providers could not be loaded: " & msg, vbExclamation, "Load Error")
+            btnSave.Enabled = False
         Else
             For Each row In ds.Tables("Providers").Rows
                 p = Nothing
@@ -94,7 +95,8 @@ Partial Public Class frmThirdPartyPrinterSettings
 
         stmt = "EXEC TPP_LoadAssignments"
         If Not DT.SelectFill(stmt, "Assignments", ds, msg) Then
-
+            MsgBox("The provider assignments could not be loaded: " & msg, vbExclamation, "Load Error")
+            btnSave.Enabled = False
         Else
             For Each row In ds.Tables("Assignments").Rows
                 ' Every row is kept in listAssigned, including types not handled by the Select
@@ -358,11 +360,11 @@ Partial Public Class frmThirdPartyPrinterSettings
                 ctxt = c
                 ' Any other-address line whose matching radio button is unchecked is blanked on
                 ' screen before it is written, so the stored value becomes empty rather than
-                ' keeping the old text. BAC address lines follow rHMOtherAddress here.
+                ' keeping the old text. BAC address lines follow rBACOtherAddress here.
                 If (afield.StartsWith("SDOtherAddressLine") AndAlso Not rSDOtherAddress.Checked) OrElse
                             (afield.StartsWith("LSOther") AndAlso Not rLSOtherAddress.Checked) OrElse
                             (afield.StartsWith("OOOtherAddressLine") AndAlso Not rOOOtherAddress.Checked) OrElse
-                            (afield.StartsWith("HMOtherAddressLine") AndAlso Not rHMOtherAddress.Checked) OrElse (afield.StartsWith("BACOtherAddressLine") AndAlso Not rHMOtherAddress.Checked) Then
+                            (afield.StartsWith("HMOtherAddressLine") AndAlso Not rHMOtherAddress.Checked) OrElse (afield.StartsWith("BACOtherAddressLine") AndAlso Not rBACOtherAddress.Checked) Then
                     ctxt.Text = ""
 
                 End If
@@ -390,7 +392,10 @@ Partial Public Class frmThirdPartyPrinterSettings
             ' and unmatched controls are skipped.
             If pid > 0 AndAlso afield <> "" Then
                 stmt = "EXEC TPP_UpdateAccountInfo " & AlmeVo.xNullFunctions.iNull(pid, 1, True) & ", " & AlmeVo.xNullFunctions.sNull(afield, 1, True) & ", " & AlmeVo.xNullFunctions.sNull(svalue, 1, True)
-                DT.Update(stmt, msg)
+                If Not DT.Update(stmt, msg) Then
+                    MsgBox("Your settings could not be saved: " & msg, vbExclamation, "Save Error")
+                    Exit Sub
+                End If
             End If
         Next
 
