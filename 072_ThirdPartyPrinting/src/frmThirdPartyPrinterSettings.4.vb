@@ -70,7 +70,6 @@ Partial Public Class frmThirdPartyPrinterSettings
                             rLSClientOfficialAddress.Checked = True
                         Case LetterStream.AccountInformation.ReturnAddressOptions.OtherAddress
                             rLSOtherAddress.Checked = True
-                            rSDOtherAddress.Checked = True
                             txtLSOtherName1.Text = lsaInfo.SenderName1
                             txtLSOtherName2.Text = lsaInfo.SenderName2
                             txtLSOtherAddr1.Text = lsaInfo.SenderAddr1
@@ -352,13 +351,14 @@ Partial Public Class frmThirdPartyPrinterSettings
                 thisAssignment.Provider = provider
             End If
 
-            Dim frm As New frmAssignedOptions(thisAssignment)
-            If frm.ShowDialog() = DialogResult.OK Then
-                ' The dialog's Assignment replaces the local one. It is saved only when the user
-                ' confirms with OK.
-                thisAssignment = frm.Assignment
-                Call thisAssignment.Save()
-            End If
+            Using frm As New frmAssignedOptions(thisAssignment)
+                If frm.ShowDialog() = DialogResult.OK Then
+                    ' The dialog's Assignment replaces the local one. It is saved only when the user
+                    ' confirms with OK.
+                    thisAssignment = frm.Assignment
+                    Call thisAssignment.Save()
+                End If
+            End Using
         End If
     End Sub
 
