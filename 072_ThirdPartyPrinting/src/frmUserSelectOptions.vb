@@ -21,9 +21,9 @@ Public Class frmUserSelectOptions
                             Case "mail type"
                                 ' SelectedItem must be set when this is read. Load selects an item
                                 ' only when one of the PossibleValues equals the stored value.
-                                opt.Value = cboLSMailType.SelectedItem.ToString
+                                If cboLSMailType.SelectedItem IsNot Nothing Then opt.Value = cboLSMailType.SelectedItem.ToString
                             Case "paper"
-                                opt.Value = cboLSPaper.SelectedItem.ToString
+                                If cboLSPaper.SelectedItem IsNot Nothing Then opt.Value = cboLSPaper.SelectedItem.ToString
                             Case "cover sheet"
                                 opt.Value = chkLSCoverSheet.Checked
                             Case "duplex"
@@ -47,9 +47,9 @@ Public Class frmUserSelectOptions
                     Case "Page-per-Page"
                         Select Case opt.Name.ToLower
                             Case "postage"
-                                opt.Value = cboPPPPostage.SelectedItem.ToString
+                                If cboPPPPostage.SelectedItem IsNot Nothing Then opt.Value = cboPPPPostage.SelectedItem.ToString
                             Case "paper color"
-                                opt.Value = cboPPPPaperColor.SelectedItem.ToString
+                                If cboPPPPaperColor.SelectedItem IsNot Nothing Then opt.Value = cboPPPPaperColor.SelectedItem.ToString
                             Case "colored ink"
                                 opt.Value = chkPPPColorInk.Checked
                             Case "double-sided"
@@ -58,13 +58,17 @@ Public Class frmUserSelectOptions
                                 opt.Value = chkPPPRush.Checked
                             Case "instructions"
                                 opt.Value = txtPPPInstructions.Text
+                            Case "certified"
+                                opt.Value = chkPPPCertified.Checked
+                            Case "first class"
+                                opt.Value = chkPPPFirstClass.Checked
                         End Select
                     Case "SouthData"
                         Select Case opt.Name.ToLower
                             Case "postage"
-                                opt.Value = cboSDPostage.SelectedItem.ToString
+                                If cboSDPostage.SelectedItem IsNot Nothing Then opt.Value = cboSDPostage.SelectedItem.ToString
                             Case "paper color"
-                                opt.Value = cboSDPaperColor.SelectedItem.ToString
+                                If cboSDPaperColor.SelectedItem IsNot Nothing Then opt.Value = cboSDPaperColor.SelectedItem.ToString
                             Case "colored ink"
                                 opt.Value = chkSDColorInk.Checked
                             Case "double-sided"
@@ -242,8 +246,8 @@ Public Class frmUserSelectOptions
                             chkPPPRush.Checked = xNullFunctions.bNull(opt.Value)
                         Case "instructions"
                             txtPPPInstructions.Text = xNullFunctions.sNull(opt.Value)
-                        ' These two checkboxes are filled here, but SelectedOptions does not read
-                        ' them back.
+                        ' These two checkboxes are filled here, and SelectedOptions reads them
+                        ' back.
                         Case "certified"
                             chkPPPCertified.Checked = xNullFunctions.bNull(opt.Value)
                         Case "first class"
