@@ -59,11 +59,12 @@ Public Class EllelorIntegration
             at = xmlDoc.CreateAttribute("xmlns:gwx") : at.Value = "http://www.greatland.com/Schemas/GWX/1.0/" : node.Attributes.Append(at)
             at = xmlDoc.CreateAttribute("xmlns:xsi") : at.Value = "http://www.w3.org/2001/XMLSchema-instance" : node.Attributes.Append(at)
             xmlDoc.AppendChild(node)
-            ' This is declared outside the association loop. A PayerCompany block is written only
-            ' when the association name differs from the last one written, even when the vendor is
-            ' in a new Payer element.
+            ' This is declared outside the association loop and cleared for each Payer element. A
+            ' PayerCompany block is written only when the association name differs from the last
+            ' one written within that Payer.
             Dim payername As String = ""
             For Each assoc As Integer In ccAssociations
+                payername = ""
                 Dim vendorIDs As New Generic.List(Of Form1099)
                 For Each f1099 As Form1099 In ARPrintableItems
                     If f1099.AssociationID = assoc Then
@@ -416,7 +417,14 @@ Public Class EllelorIntegration
             Dim svcEllelor As New ellelor.IntegrationServiceClient
             Dim address As New EndpointAddress(epAddress)
             svcEllelor.Endpoint.Address = address
-            Dim batchresp As ellelor.BatchResponse = svcEllelor.Transmit(batch)
+            Dim batchresp As ellelor.BatchResponse = Nothing
+            Try
+                batchresp = svcEllelor.Transmit(batch)
+                svcEllelor.Close()
+            Catch
+                svcEllelor.Abort()
+                Throw
+            End Try
 
             redirectURL = batchresp.RedirectUrl
             ' Error code 1 means success. Known negative codes map to readable text, and any other
