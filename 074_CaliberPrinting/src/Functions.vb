@@ -492,8 +492,8 @@ Public Module Functions
                         pdoc = EO.Pdf.PdfDocument.Merge(New EO.Pdf.PdfDocument() {pdoc, New EO.Pdf.PdfDocument(ppf.FilePathPDF)})
                     End If
                     ' The merged document is saved after every step. The file at sPath always
-                    ' holds the documents merged so far. On an exception, the path of that partial
-                    ' file is still returned.
+                    ' holds the documents merged so far. On an exception, an empty path is
+                    ' returned instead.
                     pdoc.Save(sPath)
                     iCount += 1
                     ' Progress is measured against all documents, including skipped ones. For
@@ -505,6 +505,7 @@ Public Module Functions
             Next
         Catch ex As Exception
             LogItem(ex.Message, ex.StackTrace)
+            strReturnPath = ""
         End Try
 
         Return strReturnPath
@@ -663,10 +664,10 @@ Public Module Functions
 
         'Attachments are passed as string paths
 
+        Dim eml As New System.Net.Mail.MailMessage
+        Dim cli As New System.Net.Mail.SmtpClient
         Try
 
-            Dim eml As New System.Net.Mail.MailMessage
-            Dim cli As New System.Net.Mail.SmtpClient
             Dim ds As New DataSet
             Dim a As Attachment
             Dim sFrom As String = ""
@@ -859,6 +860,9 @@ Public Module Functions
         Catch ex As Exception
             erMsg = ex.Message
             Return False
+        Finally
+            eml.Dispose()
+            cli.Dispose()
         End Try
 
         Return True
