@@ -12,16 +12,17 @@ Module PDFFunctions
         Dim b As Boolean = False
 
         Try
-            Dim pdfViewer As New PdfViewer()
-            pdfViewer.LoadDocument(file)
-            ' Turned off before Print so no status dialog appears while printing.
-            pdfViewer.ShowPrintStatusDialog = False
+            Using pdfViewer As New PdfViewer()
+                pdfViewer.LoadDocument(file)
+                ' Turned off before Print so no status dialog appears while printing.
+                pdfViewer.ShowPrintStatusDialog = False
 
-            Dim settings As New PdfPrinterSettings
-            settings.Settings.PrinterName = ActivePrinter
+                Dim settings As New PdfPrinterSettings
+                settings.Settings.PrinterName = ActivePrinter
 
-            pdfViewer.Print(settings)
-            pdfViewer.CloseDocument()
+                pdfViewer.Print(settings)
+                pdfViewer.CloseDocument()
+            End Using
 
             b = True
         Catch ex As Exception
