@@ -67,13 +67,13 @@ Partial Public Class PrintEngine
 
 
                         End If
-                    ElseIf SQL <> "" Then
+                    ElseIf eSQL <> "" Then
                         Dim pel As New ErrorReporting.PrintErrors
                         pel.LogPrintError(AlmeVo.Enums.ObjectTypes.POSTCARD, pJ.TemplateID, ErrorReporting.Enums.PrintingErrors.SQL_ERROR, eMsg, "", gUsr.RefID, DT)
                         If eMsg = "" Then
-                            eMsg = SQL
+                            eMsg = eSQL
                         Else
-                            eMsg &= "|" & SQL
+                            eMsg &= "|" & eSQL
                         End If
                     End If
                 Catch ex As Exception
@@ -132,10 +132,11 @@ Partial Public Class PrintEngine
                                 Dim iscontainedWithinATable As Boolean = IsFieldCodeInsideATable(delimitedData, fC)
 
                                 Dim pictures As New List(Of Picture)
+                                Dim iStream As IO.MemoryStream = Nothing
                                 If fCCodeName.ToLower <> "pictures" AndAlso Not IsDBNull(DR(fCCodeName)) Then
                                     '' Load the Image
                                     Dim P As New Picture
-                                    Dim iStream As New IO.MemoryStream
+                                    iStream = New IO.MemoryStream
                                     P.Bin = DR(fCCodeName)
 
                                     If fCCodeName.ToLower = "platimage" Then
@@ -218,10 +219,13 @@ Partial Public Class PrintEngine
                                     wholeImage = sb.ToString
 
                                     imageFields = imageFields & picturePrefix & wholeImage.ToString & picturepostfix
+                                    P.Image.Dispose()
 
 
                                 Next
 
+
+                                If iStream IsNot Nothing Then iStream.Dispose()
 
                                 ' The key is the code with its hidden id inserted before the
                                 ' closing bracket, e.g. "[Logo]" with ID 7 becomes "[Logo\v
