@@ -75,17 +75,26 @@ Partial Public Class PrintEngine
                 Dim cc_query As String = ""
                 Dim vnd_query As String = ""
                 Dim query As String = ""
+                Dim templateQueries As New Dictionary(Of Template, String())
 
                 'Get all Field Codes
                 query = "EXEC LoadAllFieldCodes"
-                DT.SelectFillTable(query, tFieldCodes, strError, "")
+                If Not DT.SelectFillTable(query, tFieldCodes, strError, "") Then
+                    Dim e As New PrintErrors
+                    e.LogPrintError(AlmeVo.Enums.ObjectTypes.Print, -1, ErrorReporting.Enums.PrintingErrors.PrepareErrorGeneral, strError, query, gUsr.RefID, DT)
+                    Return False
+                End If
                 For Each dr As DataRow In tFieldCodes.Rows
                     fieldcodes.Add(New FieldCode(dr))
                 Next
 
                 query = "EXEC LoadCFTypes"
                 Dim tCFTypes As New DataTable("CFTypes")
-                DT.SelectFillTable(query, tCFTypes, strError, "")
+                If Not DT.SelectFillTable(query, tCFTypes, strError, "") Then
+                    Dim e As New PrintErrors
+                    e.LogPrintError(AlmeVo.Enums.ObjectTypes.Print, -1, ErrorReporting.Enums.PrintingErrors.PrepareErrorGeneral, strError, query, gUsr.RefID, DT)
+                    Return False
+                End If
                 Dim CFTypes As New List(Of TemplateCFType)
 
                 For Each recipient As PrintRecipient In recipients
@@ -100,6 +109,9 @@ Partial Public Class PrintEngine
                     Else
                         templateIDs.Add(recipient.TemplateID)
                         query = "EXEC LoadTemplate " & iNull(recipient.TemplateID, 1, True)
+                        ' SelectFill appends to a table that is already there, so each template is
+                        ' read into a new set; otherwise a later template would get the first one's row.
+                        ds = New DataSet
                         If DT.SelectFill(query, "T", ds, strError) Then
                             For Each tr As DataRow In ds.Tables("T").Rows
                                 Dim t As New Template(tr, gUsr)
@@ -108,13 +120,15 @@ Partial Public Class PrintEngine
                                     If t.LoadRTFDocument(strError) Then
                                         If t.RTF <> "" And t.IsRTF Then bIsRTF = True
                                     Else
+                                        bIsRTF = False
                                         Dim e As New PrintErrors
                                         e.LogPrintError(AlmeVo.Enums.ObjectTypes.Template, -1, ErrorReporting.Enums.PrintingErrors.PrepareErrorGeneral, strError, "", gUsr.RefID, DT)
 
                                     End If
                                 End If
-                                ' Ends the whole job with False as soon as no template so far has
-                                ' loaded as non-empty RTF. The template is then never added to
+                                ' Ends the whole job with False as soon as this template fails to
+                                ' load or no template so far has loaded as non-empty RTF. The
+                                ' template is then never added to
                                 ' templates.
                                 If Not bIsRTF Then
                                     If strError = "" Then
@@ -263,7 +277,7 @@ Partial Public Class PrintEngine
                                                             ' to two digits after a dash, so "1234" with ID 5
                                                             ' gives "1234-05". Otherwise it is appended
                                                             ' directly, giving "12345".
-                                                            cont_query = "SELECT " & AlmeVo.Enums.ObjectTypes.Contact & " AS RefType, cn.ContactID AS RefID, ua.UnitAccountID, CASE c.AccountNumbersRun WHEN 0 THEN (ua.AccountNumber + '-' + (CASE LEN((SELECT TAcctID FROM LinkClientToTransactionAccount WHERE IsDefault = 1 AND ClientID = c.ClientID AND IsDeleted = 0)) WHEN 1 THEN '0' + CONVERT(nvarchar(1),(SELECT TAcctID FROM LinkClientToTransactionAccount WHERE IsDefault = 1 AND ClientID = c.ClientID AND IsDeleted = 0)) ELSE CONVERT(nvarchar(2),(SELECT TAcctID FROM LinkClientToTransactionAccount WHERE IsDefault = 1 AND ClientID = c.ClientID AND IsDeleted = 0)) END)) ELSE (ua.AccountNumber + CONVERT(nvarchar(1),(SELECT TAcctID FROM LinkClientToTransactionAccount WHERE IsDefault = 1 AND ClientID = c.ClientID AND IsDeleted = 0))) END AS CouponAccountNum, " & sourcetable & " AS " & afc.Code
+                                                            cont_query = "SELECT " & AlmeVo.Enums.ObjectTypes.Contact & " AS RefType, cn.ContactID AS RefID, ua.UnitAccountID, CASE c.AccountNumbersRun WHEN 0 THEN (ua.AccountNumber + '-' + (CASE LEN((SELECT TAcctID FROM LinkClientToTransactionAccount WHERE IsDefault = 1 AND ClientID = c.ClientID AND IsDeleted = 0)) WHEN 1 THEN '0' + CONVERT(nvarchar(1),(SELECT TAcctID FROM LinkClientToTransactionAccount WHERE IsDefault = 1 AND ClientID = c.ClientID AND IsDeleted = 0)) ELSE CONVERT(nvarchar(2),(SELECT TAcctID FROM LinkClientToTransactionAccount WHERE IsDefault = 1 AND ClientID = c.ClientID AND IsDeleted = 0)) END)) ELSE (ua.AccountNumber + CONVERT(nvarchar(2),(SELECT TAcctID FROM LinkClientToTransactionAccount WHERE IsDefault = 1 AND ClientID = c.ClientID AND IsDeleted = 0))) END AS CouponAccountNum, " & sourcetable & " AS " & afc.Code
                                                         Else
                                                             cont_query += ", " & sourcetable & " AS " & afc.Code
 
@@ -348,12 +362,15 @@ Partial Public Class PrintEngine
                                 ' below, whose ON clauses refer to aliases c, g, u, ua and cn that
                                 ' the FROM defines.
                                 If bContacts Then
+                                    If cont_query = "" Then cont_query = "SELECT " & AlmeVo.Enums.ObjectTypes.Contact & " AS RefType, cn.ContactID AS RefID, ua.UnitAccountID"
                                     cont_query += cont_from
                                 End If
                                 If bClientContacts Then
+                                    If cc_query = "" Then cc_query = "SELECT DISTINCT " & AlmeVo.Enums.ObjectTypes.ClientContact & " AS RefType, cc.ClientContactID AS RefID"
                                     cc_query += cc_from
                                 End If
                                 If bVendors Then
+                                    If vnd_query = "" Then vnd_query = "SELECT " & AlmeVo.Enums.ObjectTypes.Vendor & " AS RefType, vn.VendorID AS RefID"
                                     vnd_query += vnd_from
                                 End If
 
@@ -420,6 +437,7 @@ Partial Public Class PrintEngine
                                 ' This join is added even when vendors are not requested. The
                                 ' vendor query only runs when bVendors is set.
                                 vnd_query += " LEFT JOIN VendorContacts vnc ON vn.VendorID = vnc.VendorID AND vnc.IsPrimary = 1 AND vnc.IsDeleted = 0"
+                                templateQueries(t) = New String() {cont_query, cc_query, vnd_query}
                                 templates.Add(t)
                                 ' Only the first row returned for the template ID is used.
                                 Exit For
@@ -469,7 +487,10 @@ Partial Public Class PrintEngine
                         End Select
                     Next
                     t.PrintSQL = ""
-                    If bContacts And cont_query <> "" Then
+                    cont_query = templateQueries(t)(0)
+                    cc_query = templateQueries(t)(1)
+                    vnd_query = templateQueries(t)(2)
+                    If bContacts And cont_query <> "" And whereclc <> "" Then
                         cont_querywhere = cont_query & whereclc & ")"
                         ' Results go into t.PrintData as the table Contacts, ClientContacts or
                         ' Vendors. A failure logs the full SQL and stops the whole job.
@@ -479,7 +500,7 @@ Partial Public Class PrintEngine
                             Return False
                         End If
                     End If
-                    If bClientContacts And cc_query <> "" Then
+                    If bClientContacts And cc_query <> "" And whereclcc <> "" Then
                         cc_querywhere = cc_query & whereclcc & ")"
                         If Not DT.SelectFillDataset(cc_querywhere, "ClientContacts", t.PrintData, strError) Then
                             Dim e As New PrintErrors
@@ -487,7 +508,7 @@ Partial Public Class PrintEngine
                             Return False
                         End If
                     End If
-                    If bVendors And vnd_query <> "" Then
+                    If bVendors And vnd_query <> "" And whereclv <> "" Then
                         vnd_querywhere = vnd_query & whereclv & ")"
                         If Not DT.SelectFillDataset(vnd_querywhere, "Vendors", t.PrintData, strError) Then
                             Dim e As New PrintErrors
