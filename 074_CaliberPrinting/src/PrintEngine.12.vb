@@ -126,15 +126,15 @@ Partial Public Class PrintEngine
                     Dim pTemplate As Template = GetTemplate(recipient.TemplateID)
                     Dim pNewsletterJobItem As New PrintLetterJobItem
 
-                    ' iDocCount counts only recipients with templates. With 4 recipients of which
-                    ' 3 have templates, the last report is 3 * 100 / 4 = 75, not 100.
+                    ' iDocCount counts every recipient, including those without templates, so the
+                    ' last report is 100.
+                    iDocCount += 1
+
+                    RaiseEvent GenerateDocuments_StatusChanged(CType(iDocCount * 100 / masterRecipients.Count, Decimal), "Generating documents (" & iDocCount & " of " & masterRecipients.Count & ")" &
+                                                               vbNewLine & vbNewLine &
+                                                               "Please wait...")
+
                     If pTemplate IsNot Nothing Then
-
-                        iDocCount += 1
-
-                        RaiseEvent GenerateDocuments_StatusChanged(CType(iDocCount * 100 / masterRecipients.Count, Decimal), "Generating documents (" & iDocCount & " of " & masterRecipients.Count & ")" &
-                                                                   vbNewLine & vbNewLine &
-                                                                   "Please wait...")
 
                         pNewsletterJobItem.JobItemType = AlmeVo.Enums.ObjectTypes.Newsletter
                         pNewsletterJobItem.TemplateID = recipient.TemplateID
@@ -210,6 +210,9 @@ Partial Public Class PrintEngine
                                                 imageHeight = FieldCode.MaxHeight
                                                 imageWidth = (memoryImage.Width / memoryImage.Height) * imageHeight
                                             End If
+
+                                            memoryImage.Dispose()
+                                            ms.Dispose()
 
                                             'add in caption controls if a caption is present
                                             If ImageCaptionNested <> "" Then
