@@ -182,12 +182,23 @@ Partial Public Class PrintEngine
                         End If
                         'End Added
                     Else
-                        ' A failed conversion is only logged and shown to the user. The document
-                        ' keeps its IsGood value, gets no result and is not counted in
+                        ' A failed conversion is logged and shown to the user. The document gets
+                        ' a failed result and is marked not good, but is not counted in
                         ' cancelledCount.
                         Dim prntErr As New ErrorReporting.PrintErrors
                         prntErr.LogPrintError(AlmeVo.Enums.ObjectTypes.Unknown, -300, ErrorReporting.Enums.PrintingErrors.Other_Error, errStr, "", gUsr.RefID, DT)
                         MsgBox(errStr, MsgBoxStyle.Exclamation, "Informational Message")
+
+                        Dim pResult As New PrintResult
+                        pResult.Success = False
+                        pResult.FailureReason = errStr
+                        pResult.FailureType = PrintResult.FailureTypes.Other
+                        pResult.Address = doc.Address
+                        pResult.Recipient = doc.Recipient
+                        pResult.TemplateName = doc.Job.TemplateName
+
+                        doc.Results.Add(pResult)
+                        doc.IsGood = False
                     End If
                 End If
             Next
