@@ -46,11 +46,9 @@ Partial Public Class PrintEngine
         Try
             ' Overwrites the file and writes no line break, so GetFolderSettings reads the whole
             ' value back as its first line.
-            Dim sw As New StreamWriter(sPath, False)
-            sw.Write(mSelectedFolder)
-            sw.Flush()
-            sw.Close()
-            sw.Dispose()
+            Using sw As New StreamWriter(sPath, False)
+                sw.Write(mSelectedFolder)
+            End Using
         Catch ex As Exception
             Call (New ErrorReporting.PrintErrors()).LogPrintError(AlmeVo.Enums.ObjectTypes.Print, -1, ErrorReporting.Enums.PrintingErrors.REG_VIOLATION_SAVE_SELECTED_FILE_ERROR, ex.ToString, ex.StackTrace, SharedObjects.Globals.gUsr.RefID, DT)
             erMsg = ex.Message
@@ -76,6 +74,21 @@ Partial Public Class PrintEngine
                 mExtPersist = ".doc"
                 mFilterPersist = "Word documents (.doc/docx)|*.doc;*.docx"
         End Select
+    End Sub
+
+    Private Sub SaveMergedFileAs(ByVal sourcePath As String, Optional ByVal uiControl As Windows.Forms.Control = Nothing)
+        Dim dlg As New Windows.Forms.SaveFileDialog()
+        dlg.Filter = mFilterPersist
+        dlg.DefaultExt = mExtPersist.TrimStart("."c)
+        Dim result As Windows.Forms.DialogResult
+        If uiControl IsNot Nothing Then
+            uiControl.Invoke(Sub() result = dlg.ShowDialog())
+        Else
+            result = dlg.ShowDialog()
+        End If
+        If result = Windows.Forms.DialogResult.OK Then
+            IO.File.Copy(sourcePath, dlg.FileName, True)
+        End If
     End Sub
 
     ''' <summary>
@@ -163,10 +176,11 @@ Partial Public Class PrintEngine
                 Return False
             End If
 
-            ' Month, day and year are not padded, and hour and minute are joined with no
-            ' separator, so 11:05 gives "_115". Runs in the same minute reuse one folder, and the
-            ' overwriting copy below replaces that folder's earlier batch files.
-            Dim selectedFolder As String = mSelectedFolder & "\Batch Run - " & System.DateTime.Now.Month.ToString + "-" + System.DateTime.Now.Day.ToString + "-" + System.DateTime.Now.Year.ToString + "_" + System.DateTime.Now.Hour.ToString + System.DateTime.Now.Minute.ToString
+            ' Month, day, year and hour are not padded, the minute is padded to two digits and
+            ' joined to the hour with no separator, so 11:05 gives "_1105". Runs in the same
+            ' minute reuse one folder, and the overwriting copy below replaces that folder's earlier
+            ' batch files.
+            Dim selectedFolder As String = mSelectedFolder & "\Batch Run - " & System.DateTime.Now.Month.ToString + "-" + System.DateTime.Now.Day.ToString + "-" + System.DateTime.Now.Year.ToString + "_" + System.DateTime.Now.Hour.ToString + System.DateTime.Now.Minute.ToString("00")
 
             If Not Directory.Exists(selectedFolder) Then
                 Directory.CreateDirectory(selectedFolder)
@@ -198,10 +212,12 @@ Partial Public Class PrintEngine
                         IO.File.Copy(mSourceFilePathPersist, destFile, True)
                     Catch ex As Exception
                         Call (New ErrorReporting.PrintErrors()).LogPrintError(AlmeVo.Enums.ObjectTypes.Print, -1, ErrorReporting.Enums.PrintingErrors.REG_VIOLATION_SAVE_SELECTED_FILE_ERROR, ex.ToString, ex.StackTrace, SharedObjects.Globals.gUsr.RefID, DT)
-                        ' Answering No ends the run. Any other answer moves on to the next batch.
+                        ' Answering No ends the run. Yes offers another location for this batch, then
+                        ' the run moves on.
                         If (MsgBox("An error occurred while attempting to save the merged file.  The error was:  " & ex.Message & ControlChars.NewLine & ControlChars.NewLine & "Would you like to try and save this using a different filename/location?", MsgBoxStyle.Exclamation Or MsgBoxStyle.YesNo, "Merged File Save Error") = MsgBoxResult.No) Then
                             Return False
                         End If
+                        SaveMergedFileAs(mSourceFilePathPersist, uiControl)
                     End Try
                 End If
             Next
@@ -282,7 +298,7 @@ Partial Public Class PrintEngine
                 Return False
             End If
 
-            Dim selectedFolder As String = mSelectedFolder & "\Batch Run - " & System.DateTime.Now.Month.ToString + "-" + System.DateTime.Now.Day.ToString + "-" + System.DateTime.Now.Year.ToString + "_" + System.DateTime.Now.Hour.ToString + System.DateTime.Now.Minute.ToString
+            Dim selectedFolder As String = mSelectedFolder & "\Batch Run - " & System.DateTime.Now.Month.ToString + "-" + System.DateTime.Now.Day.ToString + "-" + System.DateTime.Now.Year.ToString + "_" + System.DateTime.Now.Hour.ToString + System.DateTime.Now.Minute.ToString("00")
 
             If Not Directory.Exists(selectedFolder) Then
                 Directory.CreateDirectory(selectedFolder)
@@ -313,6 +329,7 @@ Partial Public Class PrintEngine
                         If (MsgBox("An error occurred while attempting to save the merged file.  The error was:  " & ex.Message & ControlChars.NewLine & ControlChars.NewLine & "Would you like to try and save this using a different filename/location?", MsgBoxStyle.Exclamation Or MsgBoxStyle.YesNo, "Merged File Save Error") = MsgBoxResult.No) Then
                             Return False
                         End If
+                        SaveMergedFileAs(mSourceFilePathPersist)
                     End Try
                 End If
             Next
