@@ -57,6 +57,7 @@ Partial Public Class PrintEngine
                         x.Add(pic)
                     Next
                 Catch ex As Exception
+                    MethodTimeLogger.Fault(MethodInfo.GetCurrentMethod, ex)
                 End Try
             End If
             Return x
@@ -247,9 +248,9 @@ Partial Public Class PrintEngine
         MethodTimeLogger.Enter(MethodInfo.GetCurrentMethod, "Shared.Print Engine", False)
         Dim sw = Stopwatch.StartNew()
         Try
-            ' Braces are escaped first because a bare { or } in the data would open or close an
-            ' RTF group.
-            Dim charList() = {"{", "}"}
+            ' Backslashes and braces are escaped first because a bare \ would start a control word
+            ' and a bare { or } in the data would open or close an RTF group.
+            Dim charList() = {"\", "{", "}"}
             Dim prefix As String = ""
             Select Case tfc.Code
                 ' The date and time codes return early, so they skip brace escaping, line break
