@@ -239,7 +239,7 @@ Partial Public Class PrintEngine
                 ' regular assessments are:  $125.00."
                 If names.Length > 1 Then
                     statement = statement & vbCrLf & vbCrLf & "Total regular assessments are:  " & FormatCurrency(total) & "."
-                ElseIf names.Length = 0 Then
+                ElseIf name = "" Then
                     statement = "[no regular assessments]"
                 End If
 
@@ -316,7 +316,7 @@ Partial Public Class PrintEngine
                 Dim phones() As String = phone.Split("|"c)
                 Dim types() As String = itype.Split("|"c)
 
-                If names.Length > 0 Then
+                If name <> "" Then
                     For i As Integer = 0 To names.Length - 1
                         If statement = "" Then
                             statement = names(i) & " (" & types(i) & ")" & vbCrLf & vbTab & contacts(i) & vbCrLf & vbTab & phones(i)
