@@ -1689,6 +1689,7 @@ Public Class AutoReconciliation
             'Open the file for reading
             Dim sr As New IO.StreamReader(filePath)
             Dim s As String = sr.ReadToEnd
+            sr.Close()
             s = s.Replace("/", vbCrLf)
 
             Dim lines() As String = s.Split(vbNewLine)
@@ -1854,6 +1855,7 @@ Public Class AutoReconciliation
             'Open the file for reading
             Dim sr As New IO.StreamReader(filePath)
             Dim s As String = sr.ReadToEnd
+            sr.Close()
             s = s.Replace("/", vbCrLf)
 
             Dim lines() As String = s.Split(vbNewLine)
