@@ -1059,7 +1059,7 @@ Public Class AutoReconciliation
             sr.Close()
             s = s.Replace("/", vbCrLf)
 
-            Dim lines() As String = s.Split(vbNewLine)
+            Dim lines() As String = s.Split(New Char() {ControlChars.Cr, ControlChars.Lf})
 
             Dim recs As New ArrayList
 
@@ -1692,7 +1692,7 @@ Public Class AutoReconciliation
             sr.Close()
             s = s.Replace("/", vbCrLf)
 
-            Dim lines() As String = s.Split(vbNewLine)
+            Dim lines() As String = s.Split(New Char() {ControlChars.Cr, ControlChars.Lf})
 
             Dim recs As New ArrayList
 
@@ -1858,7 +1858,7 @@ Public Class AutoReconciliation
             sr.Close()
             s = s.Replace("/", vbCrLf)
 
-            Dim lines() As String = s.Split(vbNewLine)
+            Dim lines() As String = s.Split(New Char() {ControlChars.Cr, ControlChars.Lf})
 
             Dim recs As New ArrayList
 
