@@ -986,7 +986,7 @@ Public Class AutoReconciliation
 
                         Case 88
                         Case 49
-                            If ar IsNot Nothing Then
+                            If ar IsNot Nothing AndAlso recs.Contains(ar) = False Then
                                 recs.Add(ar)
                             End If
                             ar = Nothing
@@ -1152,7 +1152,7 @@ Public Class AutoReconciliation
 
                         Case 88
                         Case 49
-                            If ar IsNot Nothing Then
+                            If ar IsNot Nothing AndAlso recs.Contains(ar) = False Then
                                 recs.Add(ar)
                             End If
                             ar = Nothing
@@ -1785,7 +1785,7 @@ Public Class AutoReconciliation
 
                         Case 88
                         Case 49
-                            If ar IsNot Nothing Then
+                            If ar IsNot Nothing AndAlso recs.Contains(ar) = False Then
                                 recs.Add(ar)
                             End If
                             ar = Nothing
@@ -1951,7 +1951,7 @@ Public Class AutoReconciliation
 
                         Case 88
                         Case 49
-                            If ar IsNot Nothing Then
+                            If ar IsNot Nothing AndAlso recs.Contains(ar) = False Then
                                 recs.Add(ar)
                             End If
                             ar = Nothing
