@@ -1147,7 +1147,7 @@ Public Class AutoReconciliation
                                 newObj.RefNumber = rtNum
                                 ar.AutoRecItems.Add(newObj)
                             Catch ex As Exception
-
+                                Throw New Exception("Unable to read detail record: " & CStr(newlines(l)), ex)
                             End Try
 
                         Case 88
@@ -1780,7 +1780,7 @@ Public Class AutoReconciliation
                                 newObj.RefNumber = rtNum
                                 ar.AutoRecItems.Add(newObj)
                             Catch ex As Exception
-
+                                Throw New Exception("Unable to read detail record: " & CStr(newlines(l)), ex)
                             End Try
 
                         Case 88
@@ -1946,7 +1946,7 @@ Public Class AutoReconciliation
                                 newObj.RefNumber = rtNum
                                 ar.AutoRecItems.Add(newObj)
                             Catch ex As Exception
-
+                                Throw New Exception("Unable to read detail record: " & CStr(newlines(l)), ex)
                             End Try
 
                         Case 88
