@@ -422,7 +422,8 @@ Public Class BankStatementsReport
             Dim udate As String = xNullFunctions.Ensure2Digits(statementdate.Month).ToString & "/" & xNullFunctions.Ensure2Digits(statementdate.Day).ToString & "/" & statementdate.Year.ToString
             Dim errmsg As String = ""
             Dim fileSuccess As Boolean = False
-            ' The file name uses the unpadded year, month and day, unlike the request date.
+            ' These starting names are replaced once a file is found: the saved name is built from the
+            ' date that returned it, with the month and day padded to two digits like the request date.
             Dim defaultFileName As String = "Statement-" & assoccode & "-" & statementdate.Year & statementdate.Month & statementdate.Day
             Dim baseFileName As String = "Statement-" & assoccode & "-" & statementdate.Year & statementdate.Month & statementdate.Day
             Dim fileExtension As String = ".pdf"
@@ -431,7 +432,7 @@ Public Class BankStatementsReport
             ' Up to eight attempts, stepping back from the end date. The loop stops at the first
             ' file written, or at any error other than "error 8 - system error".
             For x As Integer = 0 To 7
-                statementdate = statementdate.AddDays(-x)
+                statementdate = statementdate.AddDays(-Math.Min(x, 1))
                 udate = xNullFunctions.Ensure2Digits(statementdate.Month).ToString & "/" & xNullFunctions.Ensure2Digits(statementdate.Day).ToString & "/" & statementdate.Year.ToString
                 ' A new date string is built on each pass; the service takes it as two-digit month
                 ' and day followed by the four-digit year.
@@ -440,6 +441,8 @@ Public Class BankStatementsReport
                     If _statementData.Length <> 0 Then
                         'write the binary data to the file
                         Dim filePathName As String = filepath
+                        baseFileName = "Statement-" & assoccode & "-" & statementdate.Year & xNullFunctions.Ensure2Digits(statementdate.Month) & xNullFunctions.Ensure2Digits(statementdate.Day)
+                        defaultFileName = baseFileName
 
                         If filePathName.EndsWith("\") = False Then
                             filePathName &= "\"
