@@ -249,7 +249,7 @@ Private Function ConverAmountTo8Digits(input As Decimal) As String
     MethodTimeLogger.Enter(System.Reflection.MethodBase.GetCurrentMethod(), "AR.Create Coupons", New Object() {input}, False)
     Dim sw As Stopwatch = System.Diagnostics.Stopwatch.StartNew()
     Try
-        Dim total As String = Math.Round(input, 2)
+        Dim total As String = Math.Round(input, 2).ToString(Globalization.CultureInfo.InvariantCulture)
         If total.Contains(".") Then
             Dim totals() As String = total.Split(".")
             If totals.Length = 2 Then
