@@ -839,8 +839,8 @@ nextentry:
                 fv.Add(xNullFunctions.dblQNull(IIf(xNullFunctions.bNull(dr("Voided")), "V", "")))	'Void
 
                 Dim complete As String = ""
-                For Each f As String In fv
-                    complete = complete & f & IIf(fv.IndexOf(f) < fv.Count - 1, ",", "")
+                For i As Integer = 0 To fv.Count - 1
+                    complete = complete & CStr(fv(i)) & IIf(i < fv.Count - 1, ",", "")
                 Next
                 sw.WriteLine(complete)
 
