@@ -106,14 +106,13 @@ Public Class frmPrintJobs
     End Sub
 
     Private Sub tsbFilters_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles tsbFilters.ItemClick
-        Dim ff As frmFilters
-
-        ff = New frmFilters(fs)
         ' Cancelling the dialog leaves the current filter unchanged.
-        If ff.ShowDialog = DialogResult.OK Then
-            FilterData()
+        Using ff As New frmFilters(fs)
+            If ff.ShowDialog = DialogResult.OK Then
+                FilterData()
 
-        End If
+            End If
+        End Using
     End Sub
 
     Private Sub tsbUpdateStatus_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles tsbUpdateStatus.ItemClick
@@ -165,16 +164,16 @@ Public Class frmPrintJobs
     End Sub
 
     Private Sub tsbConfigure_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles tsbConfigure.ItemClick
-        Dim fcf As New frmDisplayColumnsFilter(fs)
+        Using fcf As New frmDisplayColumnsFilter(fs)
+            If fcf.ShowDialog = DialogResult.OK Then
+                fs.DisplayColumns = fcf.DisplayColumns
+                ' Rebuilding the columns and then re-filtering keeps the order, visibility and row
+                ' count consistent with the new column list.
+                LoadDataGrid()
+                FilterData()
 
-        If fcf.ShowDialog = DialogResult.OK Then
-            fs.DisplayColumns = fcf.DisplayColumns
-            ' Rebuilding the columns and then re-filtering keeps the order, visibility and row
-            ' count consistent with the new column list.
-            LoadDataGrid()
-            FilterData()
-
-        End If
+            End If
+        End Using
     End Sub
 
 #End Region
