@@ -40,3 +40,39 @@ Public Class ThirdPartyPrintingTests
         Assert.Equal(3, New EO.Pdf.PdfDocument(cfc.MergedPDFPath).Pages.Count)
     End Sub
 End Class
+
+' The printer settings' dialogs on the local database, as the settings form opens them.
+Public Class ThirdPartyPrinterSettingsTests
+    Implements IClassFixture(Of LocalDatabase)
+
+    Private ReadOnly mDB As LocalDatabase
+
+    Public Sub New(db As LocalDatabase)
+        mDB = db
+        GetType(Provider).Assembly.GetType("ThirdPartyPrinting.Globals").GetProperty("DT").SetValue(Nothing, mDB.Data)
+        SharedObjects.Globals.gUsr = New SharedObjects.Usr(1, AlmeVo.Enums.UserTypes.Employee, "manager", "")
+    End Sub
+
+    ' A control of a form, by its name.
+    Private Shared Function Member(f As Object, name As String) As Object
+        Return f.GetType().GetProperty(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).GetValue(f)
+    End Function
+
+    ' Assigned options: OK keeps a stored paper choice that the provider no longer offers.
+    <Fact>
+    Public Sub AssignedOptions_KeepAStoredChoiceNoLongerOffered()
+        Dim a As New Assignment() With {.PrintJobType = Assignment.PrintJobTypes.Statements}
+        a.Provider = New Functions().GetProvider(AlmeVo.Enums.PrintingProviders.LetterStream)
+        a.LoadProviderOptions()
+        a.ProviderOptions.Single(Function(o) o.Name = "paper").Value = "ivory"
+        Assert.True(a.Save())
+        Sta.Run(Sub()
+                    Using f As New frmAssignedOptions(a)
+                        f.Show()
+                        CType(Member(f, "btnSave"), ControlsLib.DJButton).PerformClick()
+                        Assert.Equal(Windows.Forms.DialogResult.OK, f.DialogResult)
+                        Assert.Equal("ivory", f.Assignment.ProviderOptions.Single(Function(o) o.Name = "paper").Value)
+                    End Using
+                End Sub)
+    End Sub
+End Class
