@@ -22,7 +22,10 @@ Partial Public Class frmDepositEntry
         Try
             Dim rpt As New Reports.DXGridViewReport(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, SharedObjects.Globals.gUsr), gvBatch, "Pending Batch Report", "", 0)
             Dim err As String = ""
-            rpt.RunReport(err)
+            If Not rpt.RunReport(err) Then
+                MsgBox("An error occurred while generating the report.  The error was:  " & err, MsgBoxStyle.Exclamation, "Pending Batch Report")
+                Exit Sub
+            End If
             ReportGenUtility.Functions.ShowReportViewer(rpt, False)
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod(), ex)
