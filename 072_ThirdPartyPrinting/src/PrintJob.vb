@@ -42,7 +42,7 @@ Public Class PrintJob
     ''' <summary>
     ''' Looks up the assignment for the job type, groups the files by client, then posts and saves
     ''' one PrintOrder per client collection. Returns False with eMsg when there is no assignment or
-    ''' a post fails. Progress is reported in two phases, each running from 0 to 100.
+    ''' a post or its save fails. Progress is reported in two phases, each running from 0 to 100.
     ''' </summary>
     Public Function PrintThis(PrintJobType As Assignment.PrintJobTypes, files As List(Of ClientFile), bStampAndMerge As Boolean, options As List(Of ProviderOption), user As Usr, ByRef MergedPDFPath As String, ByRef eMsg As String) As Boolean
         Dim A As Assignment = New Functions().GetAssignmentFromJobType(PrintJobType)
@@ -188,7 +188,7 @@ Public Class PrintJob
                         Next
                         Try
                             If Order.PostOrder(AccountInfo, po) Then
-                                po.Save(eMsg)
+                                If Not po.Save(eMsg) Then Return False
                             Else
                                 eMsg = "This print order failed for the following reason:  " & Order.ErrorMessage
                                 Return False
@@ -252,7 +252,7 @@ Public Class PrintJob
                         If Not Po.PrintJobType = Assignment.PrintJobTypes.Coupons And Not Po.PrintJobType = Assignment.PrintJobTypes.Statements Then
                             If Order.PostOrder(AccountInfo, po) Then
                                 'send the job to Optimal Outsourcing
-                                po.Save(eMsg)
+                                If Not po.Save(eMsg) Then Return False
                             Else
                                 eMsg = "This print order failed for the following reason:  " & Order.ErrorMessage
                                 Return False
@@ -321,7 +321,7 @@ Public Class PrintJob
                         Dim response As PagePerPage.OrderResponse = New PagePerPage.OrderResponse
                         Dim msg As String = ""
                         If Order.Post(Request, po, A.Provider) Then
-                            po.Save(eMsg)
+                            If Not po.Save(eMsg) Then Return False
                         Else
                             eMsg = "This print order failed for the following reason:  " & msg
                             Return False
@@ -487,7 +487,7 @@ Public Class PrintJob
                         Order.IsDuplex = xNullFunctions.bNull(GetOption(A.ProviderOptions, "duplex-hm"))
 
                         If Order.PostOrder(HM, po, eMsg) Then
-                            po.Save(eMsg)
+                            If Not po.Save(eMsg) Then Return False
                         Else
                             eMsg = "This print order failed for the following reason:  " & eMsg
                             Return False
@@ -631,7 +631,7 @@ Public Class PrintJob
                         Try
                             If Order.PostOrder(AccountInfo, po) Then
                                 'send the job to letterstream
-                                po.Save(eMsg)
+                                If Not po.Save(eMsg) Then Return False
                             Else
                                 eMsg = "This print order failed for the following reason:  " & Order.ErrorMessage
                                 Return False
@@ -680,7 +680,7 @@ Public Class PrintJob
                         Next
                         If Order.PostOrder(AccountInfo, po) Then
                             'send the job to Optimal Outsourcing
-                            po.Save(eMsg)
+                            If Not po.Save(eMsg) Then Return False
                         Else
                             eMsg = "This print order failed for the following reason:  " & Order.ErrorMessage
                             Return False
@@ -751,7 +751,7 @@ Public Class PrintJob
                         Dim response As PagePerPage.OrderResponse = New PagePerPage.OrderResponse
                         Dim msg As String = ""
                         If Order.Post(Request, po, pa.Provider) Then
-                            po.Save(eMsg)
+                            If Not po.Save(eMsg) Then Return False
                         Else
                             eMsg = "This print order failed for the following reason:  " & msg
                             Return False
@@ -807,7 +807,7 @@ Public Class PrintJob
                         Next
 
                         If Order.PostOrder(AccountInfo, po) Then
-                            po.Save(eMsg)
+                            If Not po.Save(eMsg) Then Return False
                         Else
                             eMsg = "This print order failed for the following reason:  " & Order.ReturnMessage
                             Return False
