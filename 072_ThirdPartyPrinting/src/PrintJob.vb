@@ -564,9 +564,10 @@ Public Class PrintJob
                         Dim LS As LetterStream = New LetterStream
                         LS.LoadAccountInformation()
                         Dim AccountInfo As LetterStream.AccountInformation = LS.AccountInfo
-                        ' The name stops at the minute on a 12-hour clock, so 2:05 and 14:05 on
-                        ' the same day produce the same name for a client code.
-                        Dim postFix As String = Format(Now, "yyyyMMdd_hhmm")
+                        ' "HH" is the 24-hour clock and the name runs to the second, so two
+                        ' orders for the same client code share a file name only when made in
+                        ' the same second.
+                        Dim postFix As String = Format(Now, "yyyyMMdd_HHmmss")
                         po.Order = New LetterStream.Order(cfc.ClientCode & "_" & postFix & ".csv")
                         Dim Order As LetterStream.Order = po.Order
 
