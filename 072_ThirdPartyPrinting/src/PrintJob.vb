@@ -1127,17 +1127,17 @@ Public Class PrintJob
         Dim Str As String = ""
 
         Str = "EXEC TPP_GetReturnAddress_LetterStream " & xNullFunctions.iNull(raOption) & ", " & xNullFunctions.iNull(ClientID)
-        DT.SelectFill(Str, "RA", DS, Err)
-
-        For Each ra As DataRow In DS.Tables("RA").Rows
-            Name1 = xNullFunctions.sNull(ra("Name1"))
-            Name2 = xNullFunctions.sNull(ra("Name2"))
-            Addr1 = xNullFunctions.sNull(ra("Addr1"))
-            Addr2 = xNullFunctions.sNull(ra("Addr2"))
-            City = xNullFunctions.sNull(ra("City"))
-            State = xNullFunctions.sNull(ra("State"))
-            Zip = xNullFunctions.sNull(ra("Zip"))
-        Next
+        If DT.SelectFill(Str, "RA", DS, Err) Then
+            For Each ra As DataRow In DS.Tables("RA").Rows
+                Name1 = xNullFunctions.sNull(ra("Name1"))
+                Name2 = xNullFunctions.sNull(ra("Name2"))
+                Addr1 = xNullFunctions.sNull(ra("Addr1"))
+                Addr2 = xNullFunctions.sNull(ra("Addr2"))
+                City = xNullFunctions.sNull(ra("City"))
+                State = xNullFunctions.sNull(ra("State"))
+                Zip = xNullFunctions.sNull(ra("Zip"))
+            Next
+        End If
     End Sub
 
     ''' <summary>
