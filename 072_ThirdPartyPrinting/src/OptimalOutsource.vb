@@ -435,7 +435,7 @@ Public Class OptimalOutsource
                             writer.Write("--" & boundary & sCRLF)
 
                             writer.Write("Content-Disposition: form-data; name=""{0}""{1}{2}", "color_printing", sCRLF, sCRLF)
-                            writer.Write(oOutsourceOrder.ColorPrinting)
+                            writer.Write(If(oOutsourceOrder.ColorPrinting, "1", "0"))
                             writer.Write(sCRLF)
                             writer.Write("--" & boundary & sCRLF)
 
