@@ -469,6 +469,10 @@ Public Class OptimalOutsource
                                 httpResponse.Close()
                             End Try
                             Dim r As New OptimalOutsource.Response(jsonResponse)
+                            If String.IsNullOrEmpty(r.OrderNumber) Then
+                                mErrorMessage = If(String.IsNullOrEmpty(r.description), jsonResponse, r.description)
+                                Return False
+                            End If
                             Try
                                 With po
                                     .OrderAccepted = True
