@@ -278,8 +278,7 @@ Public Class SouthData
 
                    'write data
                    File.WriteAllText(tempPDFFileName, sRecordData)
-                   Dim eMsg As String = ""
-                   If ZipTheseFiles(tempZipFileName, arFiles, eMsg) Then
+                   If ZipTheseFiles(tempZipFileName, arFiles, mReturnMessage) Then
                        Dim zipByteArray() As Byte = GetFile(tempZipFileName)
                        ' Data must be set here so a serialized copy of the order still holds the
                        ' zip.
