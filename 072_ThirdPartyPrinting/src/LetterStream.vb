@@ -855,6 +855,7 @@ Public Class LetterStream : Inherits Provider
                 Next
 
             Catch ex As Exception
+                Throw
             End Try
         End Sub
 
