@@ -52,6 +52,7 @@ Public Class PagePerPage
                 Dim strError As String = ""
                 Dim SQL = "SELECT StatusURL FROM ThirdPartyPrinters WHERE Name = 'Page-per-Page'"
                 DT.SelectScalarString(SQL, mStatusURL, strError)
+                If mStatusURL = "" Then Throw New ThirdPartyPrinterException("Unable to load the printer service URL. " & strError)
             End If
             Return mStatusURL
         End Get
@@ -102,6 +103,7 @@ Public Class PagePerPage
                 Dim strError As String = ""
                 Dim SQL = "SELECT URL FROM ThirdPartyPrinters WHERE Name = 'Page-per-Page'"
                 DT.SelectScalarString(SQL, mApiURL, strError)
+                If mApiURL = "" Then Throw New ThirdPartyPrinterException("Unable to load the printer service URL. " & strError)
             End If
             Return mApiURL
         End Get
