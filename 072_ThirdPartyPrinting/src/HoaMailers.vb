@@ -180,6 +180,7 @@ Public Class HoaMailers
                 Dim sql As String = ""
                 sql = "SELECT URL FROM ThirdPartyPrinters WHERE Name  = 'HOAMailers'"
                 DT.SelectScalarString(sql, mApiUrl, erMsg)
+                If mApiUrl = "" Then Throw New ThirdPartyPrinterException("Unable to load the printer service URL. " & erMsg)
             End If
             Return mApiUrl
         End Get
