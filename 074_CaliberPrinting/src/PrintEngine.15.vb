@@ -104,14 +104,13 @@ Partial Public Class PrintEngine
                 End If
 
                 ' Save merged letters to a new folder inside a 'Batch Run' folder 
-                sDestFolder = mSelectedFolder + "\Batch Run - " + System.DateTime.Now.ToString("MM-dd-yyyy_hhmm")
+                sDestFolder = mSelectedFolder + "\Batch Run - " + System.DateTime.Now.ToString("MM-dd-yyyy_HHmm")
 
                 'Create "Batch Run" folder, required regardless of number of batched files 
                 If Not Directory.Exists(sDestFolder) Then
-                    ' The name uses a 12-hour clock with no AM/PM and minute precision. Two runs
-                    ' in the same minute, or twelve hours apart on the same day, land in the same
-                    ' folder. Because the copy below overwrites, the later run replaces the
-                    ' earlier files.
+                    ' The name uses a 24-hour clock and minute precision. Two runs in the same
+                    ' minute land in the same folder. Because the copy below overwrites, the later
+                    ' run replaces the earlier files.
                     Directory.CreateDirectory(sDestFolder)
                 End If
 
