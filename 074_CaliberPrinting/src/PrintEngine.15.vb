@@ -141,12 +141,13 @@ Partial Public Class PrintEngine
                             System.IO.File.Copy(mSourceFilePathPersist, dName, True)
                         Catch ex As Exception
                             Call New PrintErrors().LogPrintError(ObjectTypes.Misc, -1, PrintingErrors.misc_batch_error, ex.ToString(), ex.StackTrace, gUsr.RefID, DT)
-                            ' Answering No ends the run with False. Yes goes on to the next
-                            ' sub-list, and this one is not copied again.
+                            ' Answering No ends the run with False. Yes offers another location
+                            ' for this sub-list, then the run goes on to the next.
                             If MsgBox("An error occurred while attempting to save the merged file.  The error was:  " & ex.Message _
                                            & vbCrLf & vbCrLf & "Would you like to try and save this using a different filename/location?", _
                                            MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.Critical, _
                                            "Merged File Save Error") = MsgBoxResult.No Then Return False
+                            SaveMergedFileAs(mSourceFilePathPersist)
                         End Try
                     End If
                 Next
