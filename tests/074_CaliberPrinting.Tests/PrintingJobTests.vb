@@ -70,4 +70,53 @@ Public Class PrintingJobTests
         Dim text As String = File.ReadAllText(pe.Documents.Single().FilePathRTF)
         Assert.Contains("Dear James Carter, account WCH-0001 at 12 Willow Ln", text)
     End Sub
+
+    Private Function SavedTemplate(name As String, rtf As String) As Common_Objects.Template
+        Dim er As String = ""
+        Dim t As New Common_Objects.Template(SharedObjects.Globals.gUsr) With {
+            .Name = name, .FileName = "letter-" & Guid.NewGuid.ToString("N") & ".rtf", .IsRTF = True, .RTF = rtf}
+        Assert.True(t.SaveRTFToTemplatesFolder(er), er)
+        Assert.True(t.Save(er), er)
+        Return t
+    End Function
+
+    ' Letters to homeowners with two letters in one send: each homeowner's letter is merged from its
+    ' own letter's fields.
+    <Fact>
+    Public Sub TwoLettersInOneSend_EachMergesItsOwnFields()
+        Dim greeting = SavedTemplate("Greeting letter", "{\rtf1\ansi Dear [OwnerName]\par}")
+        Dim account = SavedTemplate("Account letter", "{\rtf1\ansi Account [AccountNumber] at [UnitAddress]\par}")
+        Dim recipients = {greeting, account}.Select(Function(t, i) New Common_Objects.PrintRecipient With {
+            .RecipientType = ObjectTypes.Contact, .RecipientID = i + 1, .ClientID = 1, .TemplateID = t.TemplateID,
+            .ContextType = PrintContextTypes.PrintFromMiscellaneous, .DeliveryMethod = DeliveryMethods.Mail}).ToList()
+
+        Dim pe As New PrintEngine
+        Assert.True(pe.PreparePrintJob_Miscellaneous(recipients, True, False, False))
+        Assert.True(pe.GenerateMiscellaneousDocuments(Nothing))
+        Assert.Contains("Dear James Carter", File.ReadAllText(pe.Documents(0).FilePathRTF))
+        Assert.Contains("Account WCH-0002 at 14 Willow Ln", File.ReadAllText(pe.Documents(1).FilePathRTF))
+    End Sub
+
+    ' Escrow documents: for a home of an association with no regular assessments and no insurance on
+    ' file, the document says so where the template lists them.
+    <Fact>
+    Public Sub AnEscrowDocument_SaysWhenNoAssessmentsOrInsuranceAreOnFile()
+        Dim er As String = ""
+        For Each code In {"[RegularAssmts]", "[Insurance]"}
+            Using cn As New OleDb.OleDbConnection(mDB.Data.ConnectionString), cmd As New OleDb.OleDbCommand("INSERT INTO FieldCodes (FieldCodeType, Code, Label, EscrowDocs) VALUES (0, ?, ?, true)", cn)
+                cmd.Parameters.AddWithValue("?", code)
+                cmd.Parameters.AddWithValue("?", code.Trim("["c, "]"c))
+                cn.Open()
+                cmd.ExecuteNonQuery()
+            End Using
+        Next
+        Dim t = SavedTemplate("Resale disclosure", "{\rtf1\ansi Assessments: [RegularAssmts]\par Insurance: [Insurance]\par}")
+
+        Dim pe As New PrintEngine
+        Dim harborViewHome As Integer = CInt(mDB.Read("SELECT UnitAccountID FROM UnitAccounts WHERE AccountNumber = ?", "HVR-0101").Rows(0)(0))
+        Assert.True(pe.GenerateEscrowDocument(t.TemplateID, New ArrayList, harborViewHome, #2/1/2026#, "Maria Lopez", er), er)
+        Dim text As String = File.ReadAllText(pe.Documents.Single().FilePathRTF)
+        Assert.Contains("Assessments: [no regular assessments]", text)
+        Assert.Contains("Insurance: [no insurance]", text)
+    End Sub
 End Class
