@@ -14,4 +14,27 @@ Public Class EllelorTests
         Assert.False(IO.Directory.Exists(dir))
     End Sub
 
+    ' The certification batch (the 1099 preview's test cases): every payer in the file carries its
+    ' payer company, also where two associations share a name. The archive's folder is missing, so
+    ' the run stops before anything is sent.
+    <Fact>
+    Public Sub ACertificationBatch_GivesEveryPayerItsCompany()
+        If Not LoggingService.LogService.IsInitialized Then LoggingService.LogService.InitSerilog("test", Function(k) Nothing)
+        Common_Objects.Globals.DT = New CaliberData.Data("Provider=SQLOLEDB;Server=local;Database=caliber;UID=caliber;PWD=caliber", "", AlmeVo.Enums.ConnectionTypes.DirectOnly)
+        Dim dir As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
+        Dim xmlPath As String = IO.Path.Combine(dir, "f.xml")
+        Dim erMsg As String = "", redirectUrl As String = ""
+        Dim cases As New APIntegration.EllelorIntegration.AvailableTestCases With {.TC52 = True, .TC53 = True}
+        Assert.False(New APIntegration.EllelorIntegration().BuildAndTransmitEllelorFile(New ArrayList, xmlPath, IO.Path.Combine(dir, "missing", "f.zip"), "u", "p", True, redirectUrl, cases, erMsg))
+        Assert.StartsWith("Failed to zip file", erMsg)
+
+        Dim doc As New Xml.XmlDocument
+        doc.Load(xmlPath)
+        Dim payers As Xml.XmlNodeList = doc.SelectNodes("//Payer")
+        Assert.Equal(2, payers.Count)
+        For Each payer As Xml.XmlNode In payers
+            Assert.Equal("GREAT LAKES HOME BUILDERS", payer.SelectSingleNode("PayerCompany/Name1")?.InnerText)
+        Next
+    End Sub
+
 End Class
