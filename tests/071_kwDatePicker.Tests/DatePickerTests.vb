@@ -41,4 +41,21 @@ Public Class DatePickerTests
         Dim again = dp.Value
         Assert.Equal(1, raised)
     End Sub
+
+    ' The calendar button of a picker with room to its right on the screen opens the calendar just
+    ' below the picker, at its left edge.
+    <Fact>
+    Public Sub TheCalendar_OpensBelowThePicker_AtItsLeftEdge()
+        Using host As New Form With {.StartPosition = FormStartPosition.Manual, .Location = Drawing.Point.Empty, .Width = 1000, .Height = 200}
+            Dim dp As New DatePicker With {.Location = New Drawing.Point(700, 10)}
+            host.Controls.Add(dp)
+            host.Show()
+            Application.DoEvents()
+            Dim button As PictureBox = dp.Controls.OfType(Of PictureBox)().Single()
+            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, {EventArgs.Empty})
+            Dim calendar As frmCalendar = Application.OpenForms.OfType(Of frmCalendar)().Single()
+            Assert.Equal(dp.PointToScreen(New Drawing.Point(0, dp.Height)), calendar.Location)
+            calendar.Close()
+        End Using
+    End Sub
 End Class
