@@ -213,13 +213,13 @@ Partial Public Class PrintEngine
                         Case "itemdate"
                             For Each mcili As MaintenanceCompanyInvoiceLineItem In mci.LineItems
                                 If mcili.Type <> TimeMaterialEntry.TimeMaterialTypes.Time Then
-                                    NewFieldCode = NewFieldCode & mcili.LineDate.ToShortDateString & " \par "
+                                    NewFieldCode = NewFieldCode & mcili.LineDate.ToShortDateString & " " & vbNewLine
                                 End If
                             Next
 
                             For Each mcili As MaintenanceCompanyInvoiceLineItem In mci.LineItems
                                 If mcili.Type = TimeMaterialEntry.TimeMaterialTypes.Time Then
-                                    NewFieldCode = NewFieldCode & mcili.LineDate.ToShortDateString & " \par "
+                                    NewFieldCode = NewFieldCode & mcili.LineDate.ToShortDateString & " " & vbNewLine
                                 End If
                             Next
                             ' A field with a nonzero ID sits in the template as "[code\v
@@ -235,12 +235,12 @@ Partial Public Class PrintEngine
                         Case "itemdesc"
                             For Each mcili As MaintenanceCompanyInvoiceLineItem In mci.LineItems
                                 If mcili.Type <> TimeMaterialEntry.TimeMaterialTypes.Time Then
-                                    NewFieldCode = NewFieldCode & mcili.Description & " \par "
+                                    NewFieldCode = NewFieldCode & mcili.Description & " " & vbNewLine
                                 End If
                             Next
                             For Each mcili As MaintenanceCompanyInvoiceLineItem In mci.LineItems
                                 If mcili.Type = TimeMaterialEntry.TimeMaterialTypes.Time Then
-                                    NewFieldCode = NewFieldCode & mcili.Description & " \par "
+                                    NewFieldCode = NewFieldCode & mcili.Description & " " & vbNewLine
                                 End If
                             Next
                             If fc.ID <> 0 Then FriendlyFieldCode = "[" & FieldCode & "\v fc:" & fc.ID & "\v0]"
@@ -250,12 +250,12 @@ Partial Public Class PrintEngine
                         Case "itemamount"
                             For Each mcili As MaintenanceCompanyInvoiceLineItem In mci.LineItems
                                 If mcili.Type <> TimeMaterialEntry.TimeMaterialTypes.Time Then
-                                    NewFieldCode = NewFieldCode & FormatCurrency(mcili.TotalAmount) & " \par "
+                                    NewFieldCode = NewFieldCode & FormatCurrency(mcili.TotalAmount) & " " & vbNewLine
                                 End If
                             Next
                             For Each mcili As MaintenanceCompanyInvoiceLineItem In mci.LineItems
                                 If mcili.Type = TimeMaterialEntry.TimeMaterialTypes.Time Then
-                                    NewFieldCode = NewFieldCode & FormatCurrency(mcili.TotalAmount) & " \par "
+                                    NewFieldCode = NewFieldCode & FormatCurrency(mcili.TotalAmount) & " " & vbNewLine
                                 End If
                             Next
                             If fc.ID <> 0 Then FriendlyFieldCode = "[" & FieldCode & "\v fc:" & fc.ID & "\v0]"
@@ -265,12 +265,12 @@ Partial Public Class PrintEngine
                         Case "itemquantity"
                             For Each mcili As MaintenanceCompanyInvoiceLineItem In mci.LineItems
                                 If mcili.Type <> TimeMaterialEntry.TimeMaterialTypes.Time Then
-                                    NewFieldCode = NewFieldCode & mcili.Quantity & " \par "
+                                    NewFieldCode = NewFieldCode & mcili.Quantity & " " & vbNewLine
                                 End If
                             Next
                             For Each mcili As MaintenanceCompanyInvoiceLineItem In mci.LineItems
                                 If mcili.Type = TimeMaterialEntry.TimeMaterialTypes.Time Then
-                                    NewFieldCode = NewFieldCode & mcili.Quantity & " \par "
+                                    NewFieldCode = NewFieldCode & mcili.Quantity & " " & vbNewLine
                                 End If
                             Next
                             If fc.ID <> 0 Then FriendlyFieldCode = "[" & FieldCode & "\v fc:" & fc.ID & "\v0]"
@@ -280,12 +280,12 @@ Partial Public Class PrintEngine
                         Case "itemcost"
                             For Each mcili As MaintenanceCompanyInvoiceLineItem In mci.LineItems
                                 If mcili.Type <> TimeMaterialEntry.TimeMaterialTypes.Time Then
-                                    NewFieldCode = NewFieldCode & FormatCurrency(mcili.AmountPer) & " \par "
+                                    NewFieldCode = NewFieldCode & FormatCurrency(mcili.AmountPer) & " " & vbNewLine
                                 End If
                             Next
                             For Each mcili As MaintenanceCompanyInvoiceLineItem In mci.LineItems
                                 If mcili.Type = TimeMaterialEntry.TimeMaterialTypes.Time Then
-                                    NewFieldCode = NewFieldCode & FormatCurrency(mcili.AmountPer) & " \par "
+                                    NewFieldCode = NewFieldCode & FormatCurrency(mcili.AmountPer) & " " & vbNewLine
                                 End If
                             Next
                             If fc.ID <> 0 Then FriendlyFieldCode = "[" & FieldCode & "\v fc:" & fc.ID & "\v0]"
