@@ -310,7 +310,7 @@ Partial Public Class PrintEngine
                                                         ' issued-to - type, then " - serial" when present,
                                                         ' then " - Issued: date - " when issued, then the
                                                         ' expiry date or "Current".
-                                                        sKeyData = sKeyData & " \par "
+                                                        sKeyData = sKeyData & " " & vbNewLine
 
                                                         sKeyData = sKeyData & AlmeVo.xNullFunctions.sNull(accessRow("IssuedTo"), 0, True) & " - " & AlmeVo.xNullFunctions.sNull(accessRow("PBKType"), 0, True)
 
