@@ -71,6 +71,17 @@ Public Class PrintingJobTests
         Assert.Contains("Dear James Carter, account WCH-0001 at 12 Willow Ln", text)
     End Sub
 
+    ' SQL whose values are parameters: the i-th ? takes the i-th value.
+    Private Sub Exec(sql As String, ParamArray values As Object())
+        Using cn As New OleDb.OleDbConnection(mDB.Data.ConnectionString), cmd As New OleDb.OleDbCommand(sql, cn)
+            For Each v As Object In values
+                cmd.Parameters.AddWithValue("?", v)
+            Next
+            cn.Open()
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
     Private Function SavedTemplate(name As String, rtf As String) As Common_Objects.Template
         Dim er As String = ""
         Dim t As New Common_Objects.Template(SharedObjects.Globals.gUsr) With {
@@ -103,12 +114,7 @@ Public Class PrintingJobTests
     Public Sub AnEscrowDocument_SaysWhenNoAssessmentsOrInsuranceAreOnFile()
         Dim er As String = ""
         For Each code In {"[RegularAssmts]", "[Insurance]"}
-            Using cn As New OleDb.OleDbConnection(mDB.Data.ConnectionString), cmd As New OleDb.OleDbCommand("INSERT INTO FieldCodes (FieldCodeType, Code, Label, EscrowDocs) VALUES (0, ?, ?, true)", cn)
-                cmd.Parameters.AddWithValue("?", code)
-                cmd.Parameters.AddWithValue("?", code.Trim("["c, "]"c))
-                cn.Open()
-                cmd.ExecuteNonQuery()
-            End Using
+            Exec("INSERT INTO FieldCodes (FieldCodeType, Code, Label, EscrowDocs) VALUES (0, ?, ?, true)", code, code.Trim("["c, "]"c))
         Next
         Dim t = SavedTemplate("Resale disclosure", "{\rtf1\ansi Assessments: [RegularAssmts]\par Insurance: [Insurance]\par}")
 
@@ -118,5 +124,22 @@ Public Class PrintingJobTests
         Dim text As String = File.ReadAllText(pe.Documents.Single().FilePathRTF)
         Assert.Contains("Assessments: [no regular assessments]", text)
         Assert.Contains("Insurance: [no insurance]", text)
+    End Sub
+
+    ' Letters to homeowners listing the account's passes, badges and keys: one item a line.
+    <Fact>
+    Public Sub AHomeownerLetter_ListsPassesBadgesAndKeysOneALine()
+        Exec("INSERT INTO FieldCodes (FieldCodeType, Code, Label, Miscellaneous) VALUES (0, ?, ?, true)", "[PassesBadgesKeys]", "Passes, badges and keys")
+        Exec("INSERT INTO PassBadgeKeyTypes (TypeID, PBKType) VALUES (?, ?), (?, ?)", 91, "Gate Key", 92, "Pool Pass")
+        Exec("INSERT INTO PassBadgeKeys (UnitAccountID, Type, IssuedDate, IssuedTo, SerialNumber) VALUES (?, ?, ?, ?, ?), (?, ?, ?, ?, ?)",
+             1, 91, #2/1/2026#, "James Carter", "K-17", 1, 92, #2/1/2026#, "James Carter", "P-3")
+        Dim t = SavedTemplate("Passes letter", "{\rtf1\ansi Your items:[PassesBadgesKeys]\par}")
+        Dim r As New Common_Objects.PrintRecipient With {.RecipientType = ObjectTypes.Contact, .RecipientID = 1, .ClientID = 1, .TemplateID = t.TemplateID,
+                                                        .ContextType = PrintContextTypes.PrintFromMiscellaneous, .DeliveryMethod = DeliveryMethods.Mail}
+        Dim pe As New PrintEngine
+        Assert.True(pe.PreparePrintJob_Miscellaneous(New List(Of Common_Objects.PrintRecipient) From {r}, True, False, False))
+        Assert.True(pe.GenerateMiscellaneousDocuments(Nothing))
+        Dim text As String = File.ReadAllText(pe.Documents.Single().FilePathRTF)
+        Assert.Contains("Your items: \par James Carter - Gate Key - K-17 - Issued: 02/01/2026 - Current \par James Carter - Pool Pass - P-3", text)
     End Sub
 End Class
