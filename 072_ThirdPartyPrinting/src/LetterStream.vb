@@ -101,8 +101,8 @@ Public Class LetterStream : Inherits Provider
                         Case "LSOtherAddress" : If bNull(drTemp("Value"), 0, True) Then .ReturnAddressOption = ReturnAddressOptions.OtherAddress
                         Case "LSOtherName1" : .SenderName1 = sNull(drTemp("Value"), 0, True)
                         Case "LSOtherName2" : .SenderName2 = sNull(drTemp("Value"), 0, True)
-                        Case "LSOtherAddress1" : .SenderAddr1 = sNull(drTemp("Value"), 0, True)
-                        Case "LSOtherAddress2" : .SenderAddr2 = sNull(drTemp("Value"), 0, True)
+                        Case "LSOtherAddr1" : .SenderAddr1 = sNull(drTemp("Value"), 0, True)
+                        Case "LSOtherAddr2" : .SenderAddr2 = sNull(drTemp("Value"), 0, True)
                         Case "LSOtherCity" : .SenderCity = sNull(drTemp("Value"), 0, True)
                         Case "LSOtherState" : .SenderState = sNull(drTemp("Value"), 0, True)
                         Case "LSOtherZip" : .SenderZip = sNull(drTemp("Value"), 0, True)
