@@ -137,7 +137,7 @@ Partial Public Class LockboxValidationFile
                         LockboxCode = LockboxCode & xNullFunctions.dblQNull(AcctState) & "," '  add in the name
                         LockboxCode = LockboxCode & xNullFunctions.dblQNull(GetMailingAddress1(ClientRow)) & ","
 
-                        LockboxCode = LockboxCode & xNullFunctions.dblQNull(ClientRow.Item("MailingAddress2")) & ","
+                        LockboxCode = LockboxCode & xNullFunctions.dblQNull(xNullFunctions.sNull(ClientRow.Item("MailingAddress2"), 0, True)) & ","
                         ' City, state and zip go through Truncate with limits of 48, 18 and 13.
                         LockboxCode = LockboxCode & xNullFunctions.dblQNull(Truncate(xNullFunctions.sNull(ClientRow("MailingCity"), 0, True), 48)) & ","
                         LockboxCode = LockboxCode & xNullFunctions.dblQNull(Truncate(xNullFunctions.sNull(ClientRow("MailingState"), 0, True), 18)) & ","
