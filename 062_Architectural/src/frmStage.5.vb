@@ -172,8 +172,6 @@ Partial Public Class frmStage
 			End If
 		End If
 
-		If nChecklistNode Is Nothing Then Exit Sub
-
 		Dim frm As New frmChecklistItem(Nothing)
 		If frm.ShowDialog() = DialogResult.OK Then
 			Dim CheckListItem As ARC_ChecklistItem = frm.CheckListItem
