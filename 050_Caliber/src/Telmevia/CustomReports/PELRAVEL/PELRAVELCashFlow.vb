@@ -250,11 +250,8 @@ Namespace Caliber.CustomReports.PELRAVEL
                         ' Only accounts with transactions or a nonzero balance are listed. The
                         ' rows are sorted by AccountNumber, so the list order, and therefore the
                         ' display order, follows account number.
-                        If PELRAVELSharedFunctions.IsOperatingInFlow(xNullFunctions.iNull(row("AccountNumber"), 0, True)) Then
+                        If PELRAVELSharedFunctions.IsOperatingInFlow(xNullFunctions.iNull(row("AccountNumber"), 0, True)) Or PELRAVELSharedFunctions.IsReserveInflow(xNullFunctions.iNull(row("AccountNumber"), 0, True)) Then
                             If Not InflowAccounts.Contains(xNullFunctions.iNull(row("AccountID"), 0, True)) Then InflowAccounts.Add(xNullFunctions.iNull(row("AccountID"), 0, True))
-                        ElseIf PELRAVELSharedFunctions.IsReserveInflow(xNullFunctions.iNull(row("AccountNumber"), 0, True)) Then
-                            If Not InflowAccounts.Contains(xNullFunctions.iNull(row("AccountID"), 0, True)) Then InflowAccounts.Add(xNullFunctions.iNull(row("AccountID"), 0, True))
-
                         End If
 
                     End If
