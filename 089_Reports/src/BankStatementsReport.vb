@@ -422,10 +422,6 @@ Public Class BankStatementsReport
             Dim udate As String = xNullFunctions.Ensure2Digits(statementdate.Month).ToString & "/" & xNullFunctions.Ensure2Digits(statementdate.Day).ToString & "/" & statementdate.Year.ToString
             Dim errmsg As String = ""
             Dim fileSuccess As Boolean = False
-            ' These starting names are replaced once a file is found: the saved name is built from the
-            ' date that returned it, with the month and day padded to two digits like the request date.
-            Dim defaultFileName As String = "Statement-" & assoccode & "-" & statementdate.Year & statementdate.Month & statementdate.Day
-            Dim baseFileName As String = "Statement-" & assoccode & "-" & statementdate.Year & statementdate.Month & statementdate.Day
             Dim fileExtension As String = ".pdf"
             Dim i As Integer = 1
             Dim _statementData As Byte()
@@ -441,8 +437,10 @@ Public Class BankStatementsReport
                     If _statementData.Length <> 0 Then
                         'write the binary data to the file
                         Dim filePathName As String = filepath
-                        baseFileName = "Statement-" & assoccode & "-" & statementdate.Year & xNullFunctions.Ensure2Digits(statementdate.Month) & xNullFunctions.Ensure2Digits(statementdate.Day)
-                        defaultFileName = baseFileName
+                        ' The saved name is built from the date that returned the file, with the month
+                        ' and day padded to two digits like the request date.
+                        Dim baseFileName As String = "Statement-" & assoccode & "-" & statementdate.Year & xNullFunctions.Ensure2Digits(statementdate.Month) & xNullFunctions.Ensure2Digits(statementdate.Day)
+                        Dim defaultFileName As String = baseFileName
 
                         If filePathName.EndsWith("\") = False Then
                             filePathName &= "\"
