@@ -27,23 +27,11 @@ Public Class DataGridViewEX
         End Set
     End Property
 
-    Protected Overrides Sub OnCurrentCellChanged(ByVal e As EventArgs)
-        ' Exceptions from the base handler and its subscribers are passed on to the caller.
-        Try
-            MyBase.OnCurrentCellChanged(e)
-        Catch ex As Exception
-            Throw
-        End Try
-    End Sub
     Protected Overrides Sub OnRowStateChanged(ByVal rowIndex As Integer, ByVal e As DataGridViewRowStateChangedEventArgs)
-        Try
-            ' While suspended, RowStateChanged is not raised.
-            If Not mSuspended Then
-                MyBase.OnRowStateChanged(rowIndex, e)
-            End If
-        Catch ex As Exception
-            Throw
-        End Try
+        ' While suspended, RowStateChanged is not raised.
+        If Not mSuspended Then
+            MyBase.OnRowStateChanged(rowIndex, e)
+        End If
     End Sub
     Protected Overrides Sub OnRowValidating(e As DataGridViewCellCancelEventArgs)
         If Not Suspended Then
