@@ -1,12 +1,9 @@
 Public Class frmSelDateAndReason
 
-    Private mInitialDate As Date = Today
-
     Public Sub New(ByVal selDate As Date)
         ' This call is required by the designer.
         Me.InitializeComponent()
         Me.Icon = SharedObjects.Globals.Favicon
-        Me.mInitialDate = selDate
         Me.mcMain.SetSelection(selDate)
         Me.mcMain.SelectionMode = DevExpress.XtraEditors.Repository.CalendarSelectionMode.Single
         Me.chkShowReversal.Visible = False
@@ -16,6 +13,7 @@ Public Class frmSelDateAndReason
         ' This call is required by the designer.
         Me.InitializeComponent()
         Me.Icon = SharedObjects.Globals.Favicon
+        Me.mcMain.SetSelection(Today)
         Me.chkShowReversal.Visible = False
 
     End Sub
@@ -25,7 +23,6 @@ Public Class frmSelDateAndReason
         ' This call is required by the designer.
         Me.InitializeComponent()
         Me.Icon = SharedObjects.Globals.Favicon
-        Me.mInitialDate = selDate
         Me.mcMain.SetSelection(selDate)
         If bIsReversal Then
             Me.chkShowReversal.Visible = True
@@ -40,7 +37,6 @@ Public Class frmSelDateAndReason
             Return Me.mcMain.SelectionStart
         End Get
         Set(value As Date)
-            Me.mInitialDate = value
             Me.mcMain.SetSelection(value)
         End Set
     End Property
@@ -59,10 +55,6 @@ Public Class frmSelDateAndReason
             Return Me.txtReason.Text
         End Get
     End Property
-
-    Private Sub frmSelectDate_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
-        Me.mcMain.SetSelection(Me.mInitialDate)
-    End Sub
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         ' Setting DialogResult closes the modal dialog and hands OK to the caller.
