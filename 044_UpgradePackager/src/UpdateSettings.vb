@@ -44,15 +44,10 @@ Public Class UpdateSettings
     Public Function Save(ByVal file As String, ByRef erMsg As String) As Boolean
         Try
             ' FileMode.Create overwrites an existing file.
-            Dim fstr As FileStream = New FileStream(file, FileMode.Create)
-            Dim formatter As New BinaryFormatter()
-            Try
+            Using fstr As FileStream = New FileStream(file, FileMode.Create)
+                Dim formatter As New BinaryFormatter()
                 formatter.Serialize(fstr, Me)
-            Finally
-                fstr.Close()
-            End Try
-            fstr.Dispose()
-            fstr = Nothing
+            End Using
         Catch ex As Exception
             erMsg = ex.Message
             Return False
@@ -67,20 +62,15 @@ Public Class UpdateSettings
         ' A missing file is not an error: the function returns True and leaves Settings unchanged.
         Try
             If System.IO.File.Exists(file) Then
-                Dim fstr As FileStream = New FileStream(file, FileMode.Open)
                 Dim formatter As New BinaryFormatter
                 ' Any type outside the accepted list makes Deserialize throw, and Load returns
                 ' False with the message.
                 formatter.Binder = New SettingsBinder()
                 Dim tmpSettings As UpdateSettings
 
-                Try
+                Using fstr As FileStream = New FileStream(file, FileMode.Open)
                     tmpSettings = DirectCast(formatter.Deserialize(fstr), UpdateSettings)
-                Finally
-                    fstr.Close()
-                End Try
-                fstr.Dispose()
-                fstr = Nothing
+                End Using
                 ' Only the loaded list is kept. It replaces the current list rather than merging
                 ' into it.
                 Me.Settings = tmpSettings.Settings
