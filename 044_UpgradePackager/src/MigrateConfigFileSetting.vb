@@ -324,21 +324,13 @@ Public Class MigrateConfigFileSetting
             sfile.Dispose()
 
             sfile = Nothing
-            Try
-                ' The file is rewritten only when a block was added; otherwise it is left as it
-                ' was.
-                If gotem Then
-                    Dim sw As New StreamWriter(sourcefilename)
-                    Try
-                        sw.Write(sb.ToString)
-                    Finally
-                        sw.Dispose()
-                    End Try
-                End If
-            Catch ex As Exception
-                ermsg = ex.Message
-                Return False
-            End Try
+            ' The file is rewritten only when a block was added; otherwise it is left as it
+            ' was.
+            If gotem Then
+                Using sw As New StreamWriter(sourcefilename)
+                    sw.Write(sb.ToString)
+                End Using
+            End If
         Catch ex As Exception
             ermsg = ex.Message
             Return False
