@@ -415,7 +415,7 @@ SkipSpace:
         retVal = input.ToString(System.Globalization.CultureInfo.InvariantCulture)
         Dim temp() As String = retVal.Split(".")
         If temp.Length = 1 Then
-            retVal = input.ToString(System.Globalization.CultureInfo.InvariantCulture) & ".00"
+            retVal &= ".00"
         ElseIf temp.Length = 2 Then
             retVal = temp(0).ToString & "."
             If temp(1).Length = 2 Then
