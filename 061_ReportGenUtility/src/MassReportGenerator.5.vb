@@ -146,16 +146,13 @@ Partial Public Class MassReportGenerator
                                     pagetoadd.Contents.Add(imgContent)
                                     Try
                                         p.Save(filename)
-                                    Catch
+                                        pdfReports.Add(New PDFReportObject(filename, "Payment Image"))
+                                        arFilestoDelete.Add(filename)
+                                        arLandscape.Add(False)
+                                    Finally
                                         jpg.Dispose()
                                         File.Delete(jpgfilename)
-                                        Throw
                                     End Try
-                                    pdfReports.Add(New PDFReportObject(filename, "Payment Image"))
-                                    arFilestoDelete.Add(filename)
-                                    arLandscape.Add(False)
-                                    jpg.Dispose()
-                                    File.Delete(jpgfilename)
                                     jpg = Nothing
                                     img2 = Nothing
                                     imgContent = Nothing
