@@ -41,7 +41,6 @@ Public Class frmSuperReportViewer
 
     Private mHTML As String = ""
     Private mRB As ReportBase = Nothing
-    Private mUseWKHTML As Boolean = False
     Private rKEY As RegistryKey = Nothing
     Private footer As String = ""
     Private header As String = ""
@@ -159,11 +158,9 @@ Public Class frmSuperReportViewer
         End If
 
 
-        ' This flag is form-wide and only this overload sets it, so it reflects the ReportBase
-        ' page added last. Each page keeps its own copy, which the PDF, portal and email exports
-        ' read for the selected tab.
-        mUseWKHTML = (mReportSize >= mMaxReportExport)
-        oPage.UseWKHTML = mUseWKHTML
+        ' Only this overload sets the flag. Each page keeps its own, which the PDF, portal and
+        ' email exports read for the selected tab.
+        oPage.UseWKHTML = (mReportSize >= mMaxReportExport)
         wb.AllowNavigation = True
         wb.IsWebBrowserContextMenuEnabled = True
         pvReports.SelectedTabPage = tp
@@ -175,7 +172,7 @@ Public Class frmSuperReportViewer
 
     ''' <summary>
     ''' The HTML is wrapped in a GenericReportHolder so the tab carries a ReportBase for exports.
-    ''' mRB is replaced only for Reconciliation reports, and mUseWKHTML is not changed here.
+    ''' mRB is replaced only for Reconciliation reports, and the page's UseWKHTML stays False.
     ''' </summary>
     Public Sub AddPage(ByVal sHTML As String, ByVal rt As Enums.ReportTypes, ByVal sReportName As String)
         Dim tp As New XtraTabPage
@@ -338,8 +335,7 @@ Public Class frmSuperReportViewer
     End Function
 
     Private Function UseWKHTMLFor(ByVal tp As XtraTabPage) As Boolean
-        If tp IsNot Nothing AndAlso TypeOf tp.Tag Is PageAttributes Then Return CType(tp.Tag, PageAttributes).UseWKHTML
-        Return mUseWKHTML
+        Return TypeOf tp.Tag Is PageAttributes AndAlso CType(tp.Tag, PageAttributes).UseWKHTML
     End Function
 
     'monitors each new page navigated to by a webbrowser object
