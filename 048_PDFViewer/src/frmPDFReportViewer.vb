@@ -160,8 +160,6 @@ Public Class frmPDFReportViewer
 
             If ClientID = 0 Then
                 MsgBox("This file cannot be emailed via Caliber because there is no Client associated with this file. You can however use Adobe Reader to email this file as needed.", MsgBoxStyle.Exclamation, "Email Warning")
-                f.Dispose()
-                Exit Sub
             Else
                 Dim arGroups As ArrayList = GetGroupIDs(ClientID)
                 f.ClientID = ClientID
@@ -216,8 +214,6 @@ Public Class frmPDFReportViewer
                         End If
                     Else
                         MsgBox("There are no email recipients for the chosen selections.", MsgBoxStyle.Exclamation, "No Email Recipients")
-                        f.Dispose()
-                        Exit Sub
                     End If
                 End If
             End If
