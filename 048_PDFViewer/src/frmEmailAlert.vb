@@ -765,211 +765,207 @@ Public Class frmEmailAlert
         arFail.Clear()
         Application.DoEvents()
 
-        If IsValidated() Then
-            Dim arEmails As ArrayList = BuildEmailAddressList()
+        Try
+            If IsValidated() Then
+                Dim arEmails As ArrayList = BuildEmailAddressList()
 
-            Dim iFailureCount As Integer = 0
-            btnClose.Text = " Cancel"
-            btnClose.ImageIndex = 1
-            btnClose.Refresh()
-            btnSend.Enabled = False
-            If arEmails.Count > 0 Then
-                If MsgBox("You are about to send an email alert out to " & arEmails.Count & " recipient" & IIf(arEmails.Count = 1, "", "s") & ".  Do you want to continue?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Confirm Email Alert") = MsgBoxResult.Yes Then
+                Dim iFailureCount As Integer = 0
+                btnClose.Text = " Cancel"
+                btnClose.ImageIndex = 1
+                btnClose.Refresh()
+                btnSend.Enabled = False
+                If arEmails.Count > 0 Then
+                    If MsgBox("You are about to send an email alert out to " & arEmails.Count & " recipient" & IIf(arEmails.Count = 1, "", "s") & ".  Do you want to continue?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Confirm Email Alert") = MsgBoxResult.Yes Then
 
-                    Dim mail As New System.Net.Mail.SmtpClient
-                    Dim c As New System.Net.Mail.MailMessage
-                    Dim iSuccessCount As Integer = 0
-                    Try
-
-                    Try
-                        ' Setting Host throws for an empty or malformed value, which is why it has
-                        ' its own handler.
-                        mail.Host = mSMTPServer
-                    Catch ex As Exception
-                        MsgBox("The Out-going Email Server address is invalid.  Please try again.", MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation, "Validation Error")
-                        Exit Sub
-                    End Try
-
-                    Try
-                        If GetLocalEmailSMTPSSL() = True Then
-                            mail.EnableSsl = True
-                        End If
-
-                        ' SmtpClient already defaults to port 25, so the port is only set for
-                        ' another non-empty value.
-                        If GetLocalEmailPortNumber() <> "" AndAlso GetLocalEmailPortNumber() <> "25" Then
-                            mail.Port = AlmeVo.xNullFunctions.iNull(GetLocalEmailPortNumber(), 0, True)
-
-                        End If
-                        If GetLocalEmailRequiresAuth() Then
-                            Dim networkCredentials As New System.Net.NetworkCredential
-                            mail.UseDefaultCredentials = False
-                            mail.Credentials = New System.Net.NetworkCredential(GetLocalEmailUserName, GetLocalEmailPassword)
-                        End If
-                    Catch ex As Exception
-                        MsgBox(ex.Message, MsgBoxStyle.Exclamation, Globals.gBrandName)
-                        Exit Sub
-
-                    End Try
-
-                    Try
-                        ' When no display name is configured, the From address itself is used as
-                        ' the display name.
-                        c.From = New System.Net.Mail.MailAddress(txtFrom.Text, IIf(mDisplayName <> "", mDisplayName, txtFrom.Text))
-
-                    Catch ex As Exception
-                        MsgBox("The 'From' address is not a valid email address.  Please try again.", MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, "Validation Error")
-                        Exit Sub
-
-                    End Try
-
-                    Dim ccAddresses As String() = txtCC.Text.Split(";"c)
-                    Dim bccAddresses As String() = txtBCC.Text.Split(";"c)
-
-                    Try
-                        For i As Integer = 0 To ccAddresses.Length - 1
-                            If ccAddresses(i).Trim <> "" Then
-                                c.CC.Add(New System.Net.Mail.MailAddress(ccAddresses(i).Trim, ccAddresses(i).Trim))
-                            End If
-                        Next
-                        For i As Integer = 0 To bccAddresses.Length - 1
-                            If bccAddresses(i).Trim <> "" Then
-                                c.Bcc.Add(New System.Net.Mail.MailAddress(bccAddresses(i).Trim, bccAddresses(i).Trim))
-                            End If
-                        Next
-                    Catch ex As Exception
-                        MsgBox("The 'CC' or 'BCC' field contains an address that is not a valid email address.  Please try again.", MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, "Validation Error")
-                        Exit Sub
-
-                    End Try
-
-                    c.IsBodyHtml = rHTML.Checked
-                    ' SelectedIndex is used directly as the MailPriority value. The designer lists
-                    ' the items as Normal, Low, High, which matches MailPriority's values 0, 1 and
-                    ' 2. Reordering or adding items changes the priority that is sent and the one
-                    ' stored in the history.
-                    c.Priority = cboPriority.SelectedIndex
-                    c.Sender = c.From
-                    For Each a As Attachment In arAttachments
-                        Dim newAttachment As New System.Net.Mail.Attachment(a.Filename)
-                        c.Attachments.Add(newAttachment)
-                    Next
-                    If mReplyToAddress <> "" Then
+                        Dim mail As New System.Net.Mail.SmtpClient
+                        Dim c As New System.Net.Mail.MailMessage
+                        Dim iSuccessCount As Integer = 0
                         Try
-                            c.ReplyToList.Add(New System.Net.Mail.MailAddress(mReplyToAddress))
 
-                        Catch ex As Exception
-                            MsgBox("The 'Reply-To' address is not a valid email address.  Please try again.", MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, "Validation Error")
-                            Exit Sub
+                            Try
+                                ' Setting Host throws for an empty or malformed value, which is why it has
+                                ' its own handler.
+                                mail.Host = mSMTPServer
+                            Catch ex As Exception
+                                MsgBox("The Out-going Email Server address is invalid.  Please try again.", MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation, "Validation Error")
+                                Exit Sub
+                            End Try
 
-                        End Try
-                    Else
-                        ' Reply-To falls back to From, so ReplyToList always has an entry when the
-                        ' receipt header below is built.
-                        c.ReplyToList.Add(c.From)
-                    End If
-                    If chkReturnReceipt.Checked Then
-                        If c.ReplyToList.Count > 0 Then
-                            Dim DNT As System.Net.Mail.MailAddress = c.ReplyToList(0)
-                            ' This header asks the receiving client to send the read receipt to
-                            ' the Reply-To address.
-                            c.Headers.Add("Disposition-Notification-To", DNT.Address)
-                        End If
-                    End If
-
-                    For i As Integer = 0 To arEmails.Count - 1
-                        lblMain.Caption = "Sending email (" & i + 1 & " of " & arEmails.Count & ")"
-                        ' Percentage after each address. For example, with 4 addresses the values
-                        ' are 25, 50, 75 and 100. VB "/" gives a Double.
-                        pbStatus.EditValue = ((i + 1) * 100) / arEmails.Count
-                        c.Body = Parse(txtBody.Text, arEmails(i))
-                        c.Subject = Parse(txtSubject.Text, arEmails(i))
-                        c.To.Clear()
-                        Try
-                            ' To.Add parses the address, so a malformed address throws here and is
-                            ' logged as a failure instead of ending the loop.
-                            c.To.Add(arEmails(i))
-                            mail.Send(c)
-                            arSuccess.Add(arEmails(i))
-                            iSuccessCount += 1
-
-                        Catch ex As Exception
-                            ' When there is an inner exception with a message, its message is
-                            ' recorded instead of the outer one. Each failure entry has the form
-                            ' "address:  message".
-                            If ex.InnerException IsNot Nothing Then
-                                If ex.InnerException.Message IsNot Nothing Then
-                                    arFail.Add(arEmails(i) & ":  " & ex.InnerException.Message)
-                                Else
-                                    arFail.Add(arEmails(i) & ":  " & ex.Message)
+                            Try
+                                If GetLocalEmailSMTPSSL() = True Then
+                                    mail.EnableSsl = True
                                 End If
+
+                                ' SmtpClient already defaults to port 25, so the port is only set for
+                                ' another non-empty value.
+                                If GetLocalEmailPortNumber() <> "" AndAlso GetLocalEmailPortNumber() <> "25" Then
+                                    mail.Port = AlmeVo.xNullFunctions.iNull(GetLocalEmailPortNumber(), 0, True)
+
+                                End If
+                                If GetLocalEmailRequiresAuth() Then
+                                    Dim networkCredentials As New System.Net.NetworkCredential
+                                    mail.UseDefaultCredentials = False
+                                    mail.Credentials = New System.Net.NetworkCredential(GetLocalEmailUserName, GetLocalEmailPassword)
+                                End If
+                            Catch ex As Exception
+                                MsgBox(ex.Message, MsgBoxStyle.Exclamation, Globals.gBrandName)
+                                Exit Sub
+
+                            End Try
+
+                            Try
+                                ' When no display name is configured, the From address itself is used as
+                                ' the display name.
+                                c.From = New System.Net.Mail.MailAddress(txtFrom.Text, IIf(mDisplayName <> "", mDisplayName, txtFrom.Text))
+
+                            Catch ex As Exception
+                                MsgBox("The 'From' address is not a valid email address.  Please try again.", MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, "Validation Error")
+                                Exit Sub
+
+                            End Try
+
+                            Dim ccAddresses As String() = txtCC.Text.Split(";"c)
+                            Dim bccAddresses As String() = txtBCC.Text.Split(";"c)
+
+                            Try
+                                For i As Integer = 0 To ccAddresses.Length - 1
+                                    If ccAddresses(i).Trim <> "" Then
+                                        c.CC.Add(New System.Net.Mail.MailAddress(ccAddresses(i).Trim, ccAddresses(i).Trim))
+                                    End If
+                                Next
+                                For i As Integer = 0 To bccAddresses.Length - 1
+                                    If bccAddresses(i).Trim <> "" Then
+                                        c.Bcc.Add(New System.Net.Mail.MailAddress(bccAddresses(i).Trim, bccAddresses(i).Trim))
+                                    End If
+                                Next
+                            Catch ex As Exception
+                                MsgBox("The 'CC' or 'BCC' field contains an address that is not a valid email address.  Please try again.", MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, "Validation Error")
+                                Exit Sub
+
+                            End Try
+
+                            c.IsBodyHtml = rHTML.Checked
+                            ' SelectedIndex is used directly as the MailPriority value. The designer lists
+                            ' the items as Normal, Low, High, which matches MailPriority's values 0, 1 and
+                            ' 2. Reordering or adding items changes the priority that is sent and the one
+                            ' stored in the history.
+                            c.Priority = cboPriority.SelectedIndex
+                            c.Sender = c.From
+                            For Each a As Attachment In arAttachments
+                                Dim newAttachment As New System.Net.Mail.Attachment(a.Filename)
+                                c.Attachments.Add(newAttachment)
+                            Next
+                            If mReplyToAddress <> "" Then
+                                Try
+                                    c.ReplyToList.Add(New System.Net.Mail.MailAddress(mReplyToAddress))
+
+                                Catch ex As Exception
+                                    MsgBox("The 'Reply-To' address is not a valid email address.  Please try again.", MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, "Validation Error")
+                                    Exit Sub
+
+                                End Try
                             Else
-                                arFail.Add(arEmails(i) & ":  " & ex.Message)
+                                ' Reply-To falls back to From, so ReplyToList always has an entry when the
+                                ' receipt header below is built.
+                                c.ReplyToList.Add(c.From)
+                            End If
+                            If chkReturnReceipt.Checked Then
+                                If c.ReplyToList.Count > 0 Then
+                                    Dim DNT As System.Net.Mail.MailAddress = c.ReplyToList(0)
+                                    ' This header asks the receiving client to send the read receipt to
+                                    ' the Reply-To address.
+                                    c.Headers.Add("Disposition-Notification-To", DNT.Address)
+                                End If
                             End If
 
-                            iFailureCount += 1
+                            For i As Integer = 0 To arEmails.Count - 1
+                                lblMain.Caption = "Sending email (" & i + 1 & " of " & arEmails.Count & ")"
+                                ' Percentage after each address. For example, with 4 addresses the values
+                                ' are 25, 50, 75 and 100. VB "/" gives a Double.
+                                pbStatus.EditValue = ((i + 1) * 100) / arEmails.Count
+                                c.Body = Parse(txtBody.Text, arEmails(i))
+                                c.Subject = Parse(txtSubject.Text, arEmails(i))
+                                c.To.Clear()
+                                Try
+                                    ' To.Add parses the address, so a malformed address throws here and is
+                                    ' logged as a failure instead of ending the loop.
+                                    c.To.Add(arEmails(i))
+                                    mail.Send(c)
+                                    arSuccess.Add(arEmails(i))
+                                    iSuccessCount += 1
+
+                                Catch ex As Exception
+                                    ' When there is an inner exception with a message, its message is
+                                    ' recorded instead of the outer one. Each failure entry has the form
+                                    ' "address:  message".
+                                    If ex.InnerException IsNot Nothing Then
+                                        If ex.InnerException.Message IsNot Nothing Then
+                                            arFail.Add(arEmails(i) & ":  " & ex.InnerException.Message)
+                                        Else
+                                            arFail.Add(arEmails(i) & ":  " & ex.Message)
+                                        End If
+                                    Else
+                                        arFail.Add(arEmails(i) & ":  " & ex.Message)
+                                    End If
+
+                                    iFailureCount += 1
+                                End Try
+                                lblSuccess.Caption = "Success: " & iSuccessCount
+                                lblFailure.Caption = "Failed: " & iFailureCount
+                                Application.DoEvents()
+                                ' Cancel is only checked after a send finishes, so the current address
+                                ' always completes first. The history is still saved, with Cancelled set.
+                                If bCancel Then
+                                    Exit For
+                                End If
+                            Next
+
+                            ' The history is saved after every confirmed run, whether the addresses
+                            ' succeeded, failed or were cancelled. Lists are joined with "|".
+                            Dim eh As New EmailLibrary.Classes.EmailAlertHistory
+                            Dim err As String = ""
+
+                            eh.AuthorName = Globals.gUser.DisplayFL
+                            eh.Body = txtBody.Text
+                            eh.DisplayName = mDisplayName
+                            eh.Priority = cboPriority.SelectedIndex
+                            eh.ReplyTo = mReplyToAddress
+                            eh.ReturnReceipt = chkReturnReceipt.Checked
+                            eh.HTML = rHTML.Checked
+                            eh.Sender = txtFrom.Text
+                            eh.SMTPServer = mSMTPServer
+                            eh.Subject = txtSubject.Text
+                            eh.ToSuccess = Join(arSuccess.ToArray, "|")
+                            eh.ToFailed = Join(arFail.ToArray, "|")
+                            eh.Cancelled = bCancel
+                            eh.Save(New CaliberData.ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), err)
+                            If chkCreateNote.Checked Then
+                                ' The note author is the From address text, not the user's name.
+                                CreateNotes(eh.Subject, eh.Body, eh.Sender, arSuccess)
+                            End If
+                            bRes = True
+                        Finally
+                            c.Dispose()
+                            mail.Dispose()
                         End Try
-                        lblSuccess.Caption = "Success: " & iSuccessCount
-                        lblFailure.Caption = "Failed: " & iFailureCount
-                        Application.DoEvents()
-                        ' Cancel is only checked after a send finishes, so the current address
-                        ' always completes first. The history is still saved, with Cancelled set.
-                        If bCancel Then
-                            Exit For
-                        End If
-                    Next
 
-                    ' The history is saved after every confirmed run, whether the addresses
-                    ' succeeded, failed or were cancelled. Lists are joined with "|".
-                    Dim eh As New EmailLibrary.Classes.EmailAlertHistory
-                    Dim err As String = ""
-
-                    eh.AuthorName = Globals.gUser.DisplayFL
-                    eh.Body = txtBody.Text
-                    eh.DisplayName = mDisplayName
-                    eh.Priority = cboPriority.SelectedIndex
-                    eh.ReplyTo = mReplyToAddress
-                    eh.ReturnReceipt = chkReturnReceipt.Checked
-                    eh.HTML = rHTML.Checked
-                    eh.Sender = txtFrom.Text
-                    eh.SMTPServer = mSMTPServer
-                    eh.Subject = txtSubject.Text
-                    eh.ToSuccess = Join(arSuccess.ToArray, "|")
-                    eh.ToFailed = Join(arFail.ToArray, "|")
-                    eh.Cancelled = bCancel
-                    eh.Save(New CaliberData.ConnectionParameters(Globals.DT.ConnectionString, Globals.DT.URL, Globals.DT.ConnectionType, SharedObjects.Globals.gUsr), err)
-                    If chkCreateNote.Checked Then
-                        ' The note author is the From address text, not the user's name.
-                        CreateNotes(eh.Subject, eh.Body, eh.Sender, arSuccess)
                     End If
-                    bRes = True
-                    Finally
-                        c.Dispose()
-                        mail.Dispose()
-                        lblMain.Caption = ""
-                        pbStatus.EditValue = 0
-                        btnClose.Text = " Close"
-                        btnClose.ImageIndex = 8
-                        bCancel = False
-                        popFileClose.Enabled = True
-                        btnSend.Enabled = True
-                    End Try
-
+                Else
+                    MsgBox("There are no recipients selected or entered for this email.  Please try again.", MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation, "No Recipients")
                 End If
-            Else
-                MsgBox("There are no recipients selected or entered for this email.  Please try again.", MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation, "No Recipients")
+
             End If
-
-        End If
-
-        ' Restores the idle state and clears bCancel so the next send starts uncancelled.
-        lblMain.Caption = ""
-        pbStatus.EditValue = 0
-        btnClose.Text = " Close"
-        btnClose.ImageIndex = 8
-        bCancel = False
-        popFileClose.Enabled = True
-        btnSend.Enabled = True
+        Finally
+            ' Restores the idle state and clears bCancel so the next send starts uncancelled, also
+            ' when a send ends early or fails.
+            lblMain.Caption = ""
+            pbStatus.EditValue = 0
+            btnClose.Text = " Close"
+            btnClose.ImageIndex = 8
+            bCancel = False
+            popFileClose.Enabled = True
+            btnSend.Enabled = True
+        End Try
         If bRes Then If MsgBox("This email alert was sent.  Would you like to see a report?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "View Email Alert Report") = MsgBoxResult.Yes Then RunEmailAlertReport(txtSubject.Text)
 
     End Sub
