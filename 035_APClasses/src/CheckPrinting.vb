@@ -1607,20 +1607,13 @@ Public Class CheckPrinting
             ' 1234.5 gives 50/100 and a whole amount 00/100.
             Dim cTest() As String = rounded.ToString("0.00", Globalization.CultureInfo.InvariantCulture).Split(".")
             Dim bTmp As String = ""
-            Dim sTmp As String = "DOLLARS"
             Dim sTmpLC As String = "Dollars"
             ' On pre-printed stock the DOLLARS word is left out, and padding is appended at the
             ' end instead.
             If ckSet.UsePrePrintedCheckStock Then
-                sTmp = ""
                 sTmpLC = ""
             End If
-            If cTest.Length = 2 Then
-                If cTest(1).Length = 1 Then cTest(1) += "0"
-                c = " and " & cTest(1) & "/100 * " & sTmpLC
-            Else
-                c = " and 00/100 * " & sTmp
-            End If
+            c = " and " & cTest(1) & "/100 * " & sTmpLC
             ' Amounts under one dollar produce no dollar words, so ZERO is used: 0.75 becomes ZERO
             ' AND 75/100 * DOLLARS.
             If r = "" Then r = "ZERO"
