@@ -1476,20 +1476,13 @@ Public Class CheckPrinting
         Dim amtText As String = ""
         Dim dcstring() As String = rounded.ToString("0.00", System.Globalization.CultureInfo.InvariantCulture).Split("."c)
         Dim amtF As String = ""
-        Dim strDollars As String = "DOLLARS"
         Dim strDollarsHoriz As String = "Dollars"
         If ckSet.UsePrePrintedCheckStock Then
-            strDollars = ""
             strDollarsHoriz = ""
         End If
         ' Cents come from the amount rounded to two places and written with a "." separator. For
         ' 12.5 that is "50", giving "and 50/100". A whole amount prints "00/100".
-        If dcstring.Length = 2 Then
-            If dcstring(1).Length = 1 Then dcstring(1) += "0"
-            amtText = " and " & dcstring(1) & "/100 * " & strDollarsHoriz
-        Else
-            amtText = " and 00/100 * " & strDollars
-        End If
+        amtText = " and " & dcstring(1) & "/100 * " & strDollarsHoriz
 
         ' ConvertCurrencyToEnglish returns "" when the dollar part is zero, so 0.75 prints as
         ' "ZERO AND 75/100 ...".
