@@ -45,7 +45,6 @@ Public Class CheckPrinting
     Private mMaxSigHeight As Integer = 43
     Private clstTop As CheckedListBox = New CheckedListBox()
     Private clstColumns As CheckedListBox = New CheckedListBox()
-    Private mFirstVisibleJColumn As Integer = -1
     Private mCheckPages As ArrayList = New ArrayList()
     Private curPage As CheckPage = Nothing
     Private CheckDate As Date = Today
@@ -1736,18 +1735,8 @@ Public Class CheckPrinting
 
                 If arHead.Length = 2 Then
                     clstColumns.Items.Add(arHead(0), xNullFunctions.bNull(arHead(1), 0, True))
-
-                    ' Set only while still -1, so the first load's index is kept for the life of
-                    ' the instance.
-                    If xNullFunctions.bNull(arHead(1), 0, True) And mFirstVisibleJColumn = -1 Then
-                        mFirstVisibleJColumn = i
-                    End If
                 End If
             Next
-        End If
-
-        If mFirstVisibleJColumn = -1 Then
-            mFirstVisibleJColumn = 0
         End If
     End Sub
 
