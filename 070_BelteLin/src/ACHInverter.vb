@@ -93,10 +93,10 @@ Public Class ACHInverter
                 ermsg = ex.Message
                 Return False
             Finally
-                CloseQuietly(sr)
-                CloseQuietly(aFile)
-                CloseQuietly(sw)
-                CloseQuietly(newFile)
+                DisposeQuietly(sr)
+                DisposeQuietly(aFile)
+                DisposeQuietly(sw)
+                DisposeQuietly(newFile)
             End Try
             Return True
         Catch ex As Exception
@@ -178,10 +178,10 @@ Public Class ACHInverter
                 ermsg = ex.Message
                 Return False
             Finally
-                CloseQuietly(sr)
-                CloseQuietly(aFile)
-                CloseQuietly(sw)
-                CloseQuietly(newFile)
+                DisposeQuietly(sr)
+                DisposeQuietly(aFile)
+                DisposeQuietly(sw)
+                DisposeQuietly(newFile)
             End Try
             Return True
         Catch ex As Exception
@@ -193,13 +193,5 @@ Public Class ACHInverter
         End Try
 
     End Function
-
-    Private Sub CloseQuietly(ByVal item As IDisposable)
-        If item Is Nothing Then Return
-        Try
-            item.Dispose()
-        Catch
-        End Try
-    End Sub
 
 End Class

@@ -143,4 +143,16 @@ Public Module Globals
 
     End Function
 
+    ''' <summary>
+    ''' Disposes a file stream, writer or reader on a cleanup path: Nothing is skipped and a
+    ''' failure to dispose is ignored.
+    ''' </summary>
+    Friend Sub DisposeQuietly(ByVal item As IDisposable)
+        If item Is Nothing Then Return
+        Try
+            item.Dispose()
+        Catch
+        End Try
+    End Sub
+
 End Module

@@ -401,12 +401,4 @@ Partial Public Class LockboxValidationFile
         End Try
     End Function
 
-    Private Sub DisposeQuietly(ByVal item As IDisposable)
-        If item Is Nothing Then Return
-        Try
-            item.Dispose()
-        Catch
-        End Try
-    End Sub
-
 End Class

@@ -510,10 +510,10 @@ Partial Public Class LockboxValidationFile
                 erMsg = ex.Message
                 returnVal = False
             Finally
-                DisposeLockboxOutput(sW)
-                DisposeLockboxOutput(OutputFile)
-                DisposeLockboxOutput(sWSTOP)
-                DisposeLockboxOutput(STOPOutputFile)
+                DisposeQuietly(sW)
+                DisposeQuietly(OutputFile)
+                DisposeQuietly(sWSTOP)
+                DisposeQuietly(STOPOutputFile)
 
             End Try
 
@@ -530,12 +530,4 @@ Partial Public Class LockboxValidationFile
         End Try
 
     End Function
-
-    Private Sub DisposeLockboxOutput(ByVal obj As IDisposable)
-        If obj Is Nothing Then Return
-        Try
-            obj.Dispose()
-        Catch
-        End Try
-    End Sub
 End Class

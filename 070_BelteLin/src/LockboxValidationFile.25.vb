@@ -846,24 +846,15 @@ Partial Public Class LockboxValidationFile
             erMsg = ex.Message
             Return False
         Finally
-            CloseLockboxWriter(m_writer, fs)
-            CloseLockboxWriter(m_writer2, fs2)
+            DisposeQuietly(m_writer)
+            DisposeQuietly(fs)
+            DisposeQuietly(m_writer2)
+            DisposeQuietly(fs2)
         End Try
 
         ' True means both files were written, flushed and closed.
         Return True
     End Function
-
-    Private Sub CloseLockboxWriter(ByVal writer As System.IO.StreamWriter, ByVal stream As System.IO.FileStream)
-        Try
-            If writer IsNot Nothing Then writer.Close()
-        Catch
-        End Try
-        Try
-            If stream IsNot Nothing Then stream.Close()
-        Catch
-        End Try
-    End Sub
 
 #End Region
 
