@@ -51,10 +51,6 @@ Partial Public Class LockboxValidationFile
                 ' format.
                 strSQL = "SELECT MgmtCoID FROM Banks WHERE BankID = " & xNullFunctions.iNull(mBankID, 1, True)
                 If oData.SelectScalarString(strSQL, retVal, erMsg) = False Then
-                    DisposeQuietly(swValidationFile)
-                    DisposeQuietly(fsValidationFile)
-                    DisposeQuietly(swStopFile)
-                    DisposeQuietly(fsStopFile)
                     Return False
                 End If
 
@@ -379,11 +375,13 @@ Partial Public Class LockboxValidationFile
                 ' Any failure inside the inner block becomes a False return with the exception's
                 ' message. It is not logged as a fault.
                 erMsg = ex.Message
+                Return False
+            Finally
+                ' Disposing again is harmless for files the run already closed.
                 DisposeQuietly(swValidationFile)
                 DisposeQuietly(fsValidationFile)
                 DisposeQuietly(swStopFile)
                 DisposeQuietly(fsStopFile)
-                Return False
             End Try
 
             Return True
