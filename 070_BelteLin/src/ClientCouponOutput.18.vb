@@ -258,8 +258,7 @@ Partial Public Class ClientCouponOutput
                 Dim clientFromResponse As QRRequest = qrUrlsResponse.Find(Function(qrClient) qrClient.ClientId = clientId AndAlso
                                                                               qrClient.Accounts.Any(Function(ca) ca.AccountId = account))
 
-                If clientFromResponse IsNot Nothing AndAlso Not String.IsNullOrEmpty(account) AndAlso _
-                   clientFromResponse.Accounts.Where(Function(ca) ca.AccountId = account).Any() Then
+                If clientFromResponse IsNot Nothing AndAlso Not String.IsNullOrEmpty(account) Then
                     Dim accountQrUrl As String = clientFromResponse.Accounts.Find(Function(ca) ca.AccountId = account).QrUrl
 
                     If Not String.IsNullOrWhiteSpace(accountQrUrl) Then
