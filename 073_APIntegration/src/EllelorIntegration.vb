@@ -59,12 +59,10 @@ Public Class EllelorIntegration
             at = xmlDoc.CreateAttribute("xmlns:gwx") : at.Value = "http://www.greatland.com/Schemas/GWX/1.0/" : node.Attributes.Append(at)
             at = xmlDoc.CreateAttribute("xmlns:xsi") : at.Value = "http://www.w3.org/2001/XMLSchema-instance" : node.Attributes.Append(at)
             xmlDoc.AppendChild(node)
-            ' This is declared outside the association loop and cleared for each Payer element. A
-            ' PayerCompany block is written only when the association name differs from the last
-            ' one written within that Payer.
-            Dim payername As String = ""
             For Each assoc As Integer In ccAssociations
-                payername = ""
+                ' Each Payer element starts with no name. A PayerCompany block is written only
+                ' when the association name differs from the last one written within that Payer.
+                Dim payername As String = ""
                 Dim vendorIDs As New Generic.List(Of Form1099)
                 For Each f1099 As Form1099 In ARPrintableItems
                     If f1099.AssociationID = assoc Then
