@@ -798,11 +798,7 @@ nextentry:
 				fv.Add(xNullFunctions.dblQNull(PadValue(xNullFunctions.sNull(dr("PayeeName")), 40)))	'Name
 				fv.Add(xNullFunctions.dblQNull(IIf(xNullFunctions.bNull(dr("Voided")), "V", "")))	'Void
 
-				Dim complete As String = ""
-				For i As Integer = 0 To fv.Count - 1
-					complete = complete & CStr(fv(i)) & IIf(i < fv.Count - 1, ",", "")
-				Next
-				sw.WriteLine(complete)
+				sw.WriteLine(String.Join(",", fv.ToArray))
 
 				'put the flag in the DB that these were archived.
 				update.Add("EXEC SavePosPayItem " & xNullFunctions.iNull(dr("PaymentID")) & "," & xNullFunctions.iNull(mPPFileID, 1))
@@ -838,11 +834,7 @@ nextentry:
                 fv.Add(xNullFunctions.dblQNull(PadValue(xNullFunctions.sNull(dr("PayeeName")), 128)))	'Name
                 fv.Add(xNullFunctions.dblQNull(IIf(xNullFunctions.bNull(dr("Voided")), "V", "")))	'Void
 
-                Dim complete As String = ""
-                For i As Integer = 0 To fv.Count - 1
-                    complete = complete & CStr(fv(i)) & IIf(i < fv.Count - 1, ",", "")
-                Next
-                sw.WriteLine(complete)
+                sw.WriteLine(String.Join(",", fv.ToArray))
 
                 'put the flag in the DB that these were archived.
                 update.Add("EXEC SavePosPayItem " & xNullFunctions.iNull(dr("PaymentID")) & "," & xNullFunctions.iNull(mPPFileID, 1))
