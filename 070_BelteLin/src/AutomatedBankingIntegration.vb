@@ -228,11 +228,7 @@ Partial Public Class AutomatedBankingIntegration
 
             ' Any failure here is passed to the caller before any day in the range is
             ' posted.
-            Try
-                listLastProcessedDates.AddRange(GetDatesForProcessedBankBatches(BankID, dHardDate))
-            Catch ex As Exception
-                Throw
-            End Try
+            listLastProcessedDates.AddRange(GetDatesForProcessedBankBatches(BankID, dHardDate))
 
             For i As Integer = 0 To numdays
 
