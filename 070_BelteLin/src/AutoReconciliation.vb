@@ -1541,57 +1541,53 @@ Public Class AutoReconciliation
     End Function
 
     Private Sub ProcessQUAVENOTransactions(lClientIDs As List(Of Integer), ByRef lAutoRec As List(Of Common_Objects.AutoRec), ByRef lTrans As List(Of Common_Objects.QUAVENOTransaction), ldt As CaliberData.Data)
-        Try
-            'Adding singular interest codes that should have a positve CheckAmount and "IsInterest" set to true
-            Dim InterestClass1() As String = {"DD39", "DD15", "DD69", "DD41", "DD49", "DD2500", "SV15", "SV39", "SV49", "SV2500", "CD1", "CD92", "CD201"}
-            Dim FeeClass1() As String = {"DD5101", "DD5310", "DD61", "DD5102", "DD5118", "DD5307", "DD5309", "DD7302", "DD7310", "SV61", "SV5301", "SV7302"}
-            Dim FlipAmountClass1() As String = {"DD310", "DD101", "DD102", "DD0010"}
-            Dim NSFClass1() As String = {"DD52", "DD7100"}
+        'Adding singular interest codes that should have a positve CheckAmount and "IsInterest" set to true
+        Dim InterestClass1() As String = {"DD39", "DD15", "DD69", "DD41", "DD49", "DD2500", "SV15", "SV39", "SV49", "SV2500", "CD1", "CD92", "CD201"}
+        Dim FeeClass1() As String = {"DD5101", "DD5310", "DD61", "DD5102", "DD5118", "DD5307", "DD5309", "DD7302", "DD7310", "SV61", "SV5301", "SV7302"}
+        Dim FlipAmountClass1() As String = {"DD310", "DD101", "DD102", "DD0010"}
+        Dim NSFClass1() As String = {"DD52", "DD7100"}
 
-            For Each pt As Common_Objects.QUAVENOTransaction In lTrans
-                Dim ar As Common_Objects.AutoRec = GetAutoRecObject(lClientIDs, lAutoRec, pt)
+        For Each pt As Common_Objects.QUAVENOTransaction In lTrans
+            Dim ar As Common_Objects.AutoRec = GetAutoRecObject(lClientIDs, lAutoRec, pt)
 
-                Dim isFee As Boolean = FeeClass1.Contains(pt.TranCodeID.ToUpper())
-                Dim isInterest As Boolean = pt.TranCodeID.Contains("0010")
+            Dim isFee As Boolean = FeeClass1.Contains(pt.TranCodeID.ToUpper())
+            Dim isInterest As Boolean = pt.TranCodeID.Contains("0010")
 
-                If ar IsNot Nothing Then
-                    If Not AutoRecItemAlreadyExists(ar, pt) Then
-                        Dim ri As New Common_Objects.AutoRecItem
-                        With ri
-                            .CheckAmount = pt.TransactionAmount
-                            Try
-                                .CheckNumber = pt.CheckNumber
-                            Catch ex As Exception
-                            End Try
-                            .ClearedDate = pt.TransactionDate
-                            .Description = pt.TransactionDescription
-                            .ItemType = IIf(pt.TransactionType.ToLower = "c", Common_Objects.AutoRecItem.ItemTypes.Deposit_ACH, IIf(pt.CheckNumber > 0, Common_Objects.AutoRecItem.ItemTypes.Check, Common_Objects.AutoRecItem.ItemTypes.Payment_ACH))
-                            .RefNumber = pt.TransactionID
-                            .TranCode = xNullFunctions.sNull(pt.TranCodeID, 0, True)
+            If ar IsNot Nothing Then
+                If Not AutoRecItemAlreadyExists(ar, pt) Then
+                    Dim ri As New Common_Objects.AutoRecItem
+                    With ri
+                        .CheckAmount = pt.TransactionAmount
+                        Try
+                            .CheckNumber = pt.CheckNumber
+                        Catch ex As Exception
+                        End Try
+                        .ClearedDate = pt.TransactionDate
+                        .Description = pt.TransactionDescription
+                        .ItemType = IIf(pt.TransactionType.ToLower = "c", Common_Objects.AutoRecItem.ItemTypes.Deposit_ACH, IIf(pt.CheckNumber > 0, Common_Objects.AutoRecItem.ItemTypes.Check, Common_Objects.AutoRecItem.ItemTypes.Payment_ACH))
+                        .RefNumber = pt.TransactionID
+                        .TranCode = xNullFunctions.sNull(pt.TranCodeID, 0, True)
 
-                            If InterestClass1.Contains(pt.TranCodeID.ToUpper()) Then
-                                .IsInterest = True
-                            End If
+                        If InterestClass1.Contains(pt.TranCodeID.ToUpper()) Then
+                            .IsInterest = True
+                        End If
 
-                            If FeeClass1.Contains(pt.TranCodeID.ToUpper()) Then
-                                .IsFee = True
-                            End If
+                        If FeeClass1.Contains(pt.TranCodeID.ToUpper()) Then
+                            .IsFee = True
+                        End If
 
-                            If NSFClass1.Contains(pt.TranCodeID.ToUpper()) Then
-                                InitiateNSFAlert(pt, ldt)
-                            End If
+                        If NSFClass1.Contains(pt.TranCodeID.ToUpper()) Then
+                            InitiateNSFAlert(pt, ldt)
+                        End If
 
-                            If FlipAmountClass1.Contains(pt.TranCodeID.ToUpper()) Then
-                                .CheckAmount = System.Math.Abs(.CheckAmount) * -1
-                            End If
-                        End With
-                        ar.AutoRecItems.Add(ri)
-                    End If
+                        If FlipAmountClass1.Contains(pt.TranCodeID.ToUpper()) Then
+                            .CheckAmount = System.Math.Abs(.CheckAmount) * -1
+                        End If
+                    End With
+                    ar.AutoRecItems.Add(ri)
                 End If
-            Next
-        Catch ex As Exception
-            Throw
-        End Try
+            End If
+        Next
     End Sub
 
     Private Function InitiateNSFAlert(pt As Common_Objects.QUAVENOTransaction, ldt As CaliberData.Data) As Boolean
