@@ -558,11 +558,6 @@ Partial Public Class AutomatedBankingIntegration
             Dim result As String = ""
             Dim doLoop As Boolean = False
 
-            ' These starting names are replaced once a file is found. The saved name is
-            ' built from the date that actually returned the file, with the month and day
-            ' padded to two digits like myDate.
-            Dim basefilename As String = "Statement-" + assoccode + "-" & statementdate.Year & statementdate.Month & statementdate.Day
-            Dim inputFileName As String = "Statement-" + assoccode + "-" & statementdate.Year & statementdate.Month & statementdate.Day
             Dim outputfileExt As String = ".pdf"
             Dim fileCount As Integer = 1
             For i As Integer = 0 To 7 ' giving us a seven day window to look for the statement files. If errors occur from us not finding the files when FTP server is done holding them then we need to increase the day count.
@@ -607,8 +602,10 @@ Partial Public Class AutomatedBankingIntegration
                     'write the file to the smartstreet directory for the association.
 
                     Dim targetName As String = filePath
-                    basefilename = "Statement-" + assoccode + "-" & statementdate.Year & Ensure2Digits(statementdate.Month).ToString() & Ensure2Digits(statementdate.Day).ToString()
-                    inputFileName = basefilename
+                    ' The saved name is built from the date that actually returned the file, with
+                    ' the month and day padded to two digits like myDate.
+                    Dim basefilename As String = "Statement-" + assoccode + "-" & statementdate.Year & Ensure2Digits(statementdate.Month).ToString() & Ensure2Digits(statementdate.Day).ToString()
+                    Dim inputFileName As String = basefilename
                     If Not targetName.EndsWith("\") Then
                         targetName += "\"
 
