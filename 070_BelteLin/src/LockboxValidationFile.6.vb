@@ -102,7 +102,8 @@ Partial Public Class LockboxValidationFile
                         lockboxID = xNullFunctions.sNull(ClientRow("LockBoxID"), 0, True)
                         ' The last matching group row wins and replaces the client's own
                         ' LockBoxID. If there are no matching rows, the client-level code stays.
-                        SetAtGroupRows = dsValidations.Tables("PCGT").Select("SetAtGroup = 1 AND ClientID = " & xNullFunctions.iNull(ClientRow("ClientID"), 0, True) & " AND GroupID = " & xNullFunctions.iNull(ClientRow("GroupID"), 0, True) & " AND TAcctID = " & xNullFunctions.iNull(If(ClientAccountNumbers.IndexOf(CA) >= 1 AndAlso ClientAccountNumbers.IndexOf(CA) <= ClientAccountTAcctIDs.Count, ClientAccountTAcctIDs(ClientAccountNumbers.IndexOf(CA) - 1), CObj(0)), 0, True))
+                        Dim caIndex As Integer = ClientAccountNumbers.IndexOf(CA)
+                        SetAtGroupRows = dsValidations.Tables("PCGT").Select("SetAtGroup = 1 AND ClientID = " & xNullFunctions.iNull(ClientRow("ClientID"), 0, True) & " AND GroupID = " & xNullFunctions.iNull(ClientRow("GroupID"), 0, True) & " AND TAcctID = " & xNullFunctions.iNull(If(caIndex >= 1 AndAlso caIndex <= ClientAccountTAcctIDs.Count, ClientAccountTAcctIDs(caIndex - 1), CObj(0)), 0, True))
                         For Each row1 In SetAtGroupRows
                             lockboxID = xNullFunctions.sNull(row1("LockboxCode"), 0, True)
                         Next
