@@ -124,7 +124,7 @@ Public Class QueuedCoupon
     ''' OLE DB binds parameters by position, so this order must match the procedure's parameter
     ''' list.
     ''' </summary>
-    Private Function LoadDBParams() As OleDb.OleDbParameter()
+    Private Function LoadDBParams(ByVal endDate As Date) As OleDb.OleDbParameter()
 
         Dim dbParams As ArrayList
 
@@ -138,7 +138,7 @@ Public Class QueuedCoupon
         dbParams.Add(BuildParam.BuildParam(OleDb.OleDbType.Boolean, mOutput, "@Output", ParameterDirection.Input))
         dbParams.Add(BuildParam.BuildParam(OleDb.OleDbType.Date, mCouponDate, "@CouponDate", ParameterDirection.Input))
         dbParams.Add(BuildParam.BuildParam(OleDb.OleDbType.Date, mStartDate, "@StartDate", ParameterDirection.Input))
-        dbParams.Add(BuildParam.BuildParam(OleDb.OleDbType.Date, mEndDate, "@EndDate", ParameterDirection.Input))
+        dbParams.Add(BuildParam.BuildParam(OleDb.OleDbType.Date, endDate, "@EndDate", ParameterDirection.Input))
         dbParams.Add(BuildParam.BuildParam(OleDb.OleDbType.Integer, mTAcctID, "@TAcctID", ParameterDirection.Input))
         dbParams.Add(BuildParam.BuildParam(OleDb.OleDbType.Boolean, mIsDeleted, "@IsDeleted", ParameterDirection.Input))
         ' gUsr is read here without the Nothing check that GetNextBatchID uses. An exception from
@@ -158,16 +158,9 @@ Public Class QueuedCoupon
             ' Moves EndDate to one day before the same day of the next month. For example, the 1st
             ' of March becomes the 31st of March. Only the value sent is shifted; the field keeps
             ' its value, so each call to Save shifts from the same date.
-            Dim origEndDate As Date = mEndDate
-            mEndDate = mEndDate.AddMonths(1).AddDays(-1)
-
             Dim params() As OleDb.OleDbParameter
 
-            Try
-                params = LoadDBParams()
-            Finally
-                mEndDate = origEndDate
-            End Try
+            params = LoadDBParams(mEndDate.AddMonths(1).AddDays(-1))
             If Not Common_Objects.Globals.DT.ExecuteSP("[SaveQueuedCoupon]", params, erMsg) Then Return False
             ' This relies on @NewID being added last in LoadDBParams.
             mID = params(params.Length - 1).Value
