@@ -403,35 +403,35 @@ Public Class HoaMailers
             Dim filesToUpload As New List(Of String)
 
             For Each row As HoaMailers.Data In mDataRecords
-                sb.AppendLine(Me.AddDQ(row.AccountID) & "," &
-                Me.AddDQ(row.AssociationID) & "," &
-                Me.AddDQ(row.ManagementID) & "," &
-                Me.AddDQ(row.CorrespondenceID) & "," &
+                sb.AppendLine(dblQNull(row.AccountID) & "," &
+                dblQNull(row.AssociationID) & "," &
+                dblQNull(row.ManagementID) & "," &
+                dblQNull(row.CorrespondenceID) & "," &
                 row.PDFStartingPageNum & "," &
                 row.PDFNumPages & "," &
-                Me.AddDQ(row.PDFFilename.Substring(row.PDFFilename.LastIndexOf("\") + 1)) & "," &
-                Me.AddDQ(row.MailingAddress1) & "," &
-                Me.AddDQ(row.MailingAddress2) & "," &
-                Me.AddDQ(row.MailingAddress3) & "," &
-                Me.AddDQ(row.MailingAddress4) & "," &
-                Me.AddDQ(row.MailingAddress5) & "," &
-                Me.AddDQ(row.MailingAddressCountry) & "," &
-                Me.AddDQ(row.ReturnAddress1) & "," &
-                Me.AddDQ(row.ReturnAddress2) & "," &
-                Me.AddDQ(row.ReturnAddress3) & "," &
-                Me.AddDQ(row.ReturnAddress4) & "," &
-                Me.AddDQ(row.ReturnAddress5) & "," &
-                Me.AddDQ(row.ReturnAddressCountry) & "," &
-                Me.AddDQ(row.RemitAddress1) & "," &
-                Me.AddDQ(row.RemitAddress2) & "," &
-                Me.AddDQ(row.RemitAddress3) & "," &
-                Me.AddDQ(row.RemitAddress4) & "," &
-                Me.AddDQ(row.RemitAddress5) & "," &
-                Me.AddDQ(row.RemitAddressCountry) & "," &
-                Me.AddDQ(row.includeReturnEnvelope) & "," &
-                Me.AddDQ(row.isCertified) & "," &
-                Me.AddDQ(row.isColor) & "," &
-                Me.AddDQ(row.isDuplex))
+                dblQNull(row.PDFFilename.Substring(row.PDFFilename.LastIndexOf("\") + 1)) & "," &
+                dblQNull(row.MailingAddress1) & "," &
+                dblQNull(row.MailingAddress2) & "," &
+                dblQNull(row.MailingAddress3) & "," &
+                dblQNull(row.MailingAddress4) & "," &
+                dblQNull(row.MailingAddress5) & "," &
+                dblQNull(row.MailingAddressCountry) & "," &
+                dblQNull(row.ReturnAddress1) & "," &
+                dblQNull(row.ReturnAddress2) & "," &
+                dblQNull(row.ReturnAddress3) & "," &
+                dblQNull(row.ReturnAddress4) & "," &
+                dblQNull(row.ReturnAddress5) & "," &
+                dblQNull(row.ReturnAddressCountry) & "," &
+                dblQNull(row.RemitAddress1) & "," &
+                dblQNull(row.RemitAddress2) & "," &
+                dblQNull(row.RemitAddress3) & "," &
+                dblQNull(row.RemitAddress4) & "," &
+                dblQNull(row.RemitAddress5) & "," &
+                dblQNull(row.RemitAddressCountry) & "," &
+                dblQNull(row.includeReturnEnvelope) & "," &
+                dblQNull(row.isCertified) & "," &
+                dblQNull(row.isColor) & "," &
+                dblQNull(row.isDuplex))
                 filesToUpload.Add(row.PDFFilename)
             Next
 
@@ -447,10 +447,6 @@ Public Class HoaMailers
             Else
                 Throw New IOException(erMsg)
             End If
-        End Function
-
-        Private Function AddDQ(value As String) As String
-            Return """" & If(value, "").Replace("""", """""") & """"
         End Function
 
         Private Sub PutFileAsync(putUrl As String, filePath As String)

@@ -396,10 +396,6 @@ Public Class LetterStream : Inherits Provider
 #End Region
 
 #Region " functions "
-        Private Shared Function CsvEscape(ByVal value As String) As String
-            If value Is Nothing Then Return ""
-            Return value.Replace("""", """""")
-        End Function
         Private Function GenerateFileStream() As Boolean
             Try
                 Dim sUniqueID As String = Guid.NewGuid().ToString()
@@ -429,20 +425,20 @@ Public Class LetterStream : Inherits Provider
                     If l_strCSVContents <> "" Then l_strCSVContents &= vbCrLf
                     l_strCSVContents &= """" & ld.UniqueDocID & ""","
                     l_strCSVContents &= """" & ld.PDFFilename.Substring(ld.PDFFilename.LastIndexOf("\") + 1) & ""","
-                    l_strCSVContents &= """" & CsvEscape(ld.RecipientName1) & ""","
-                    l_strCSVContents &= """" & CsvEscape(ld.RecipientName2) & ""","
-                    l_strCSVContents &= """" & CsvEscape(ld.RecipientAddr1) & ""","
-                    l_strCSVContents &= """" & CsvEscape(ld.RecipientAddr2) & ""","
-                    l_strCSVContents &= """" & CsvEscape(ld.RecipientCity) & ""","
-                    l_strCSVContents &= """" & CsvEscape(ld.RecipientState) & ""","
-                    l_strCSVContents &= """" & CsvEscape(ld.RecipientZip) & ""","
-                    l_strCSVContents &= """" & CsvEscape(ld.SenderName1) & ""","
-                    l_strCSVContents &= """" & CsvEscape(ld.SenderName2) & ""","
-                    l_strCSVContents &= """" & CsvEscape(ld.SenderAddr1) & ""","
-                    l_strCSVContents &= """" & CsvEscape(ld.SenderAddr2) & ""","
-                    l_strCSVContents &= """" & CsvEscape(ld.SenderCity) & ""","
-                    l_strCSVContents &= """" & CsvEscape(ld.SenderState) & ""","
-                    l_strCSVContents &= """" & CsvEscape(ld.SenderZip) & ""","
+                    l_strCSVContents &= dblQNull(ld.RecipientName1) & ","
+                    l_strCSVContents &= dblQNull(ld.RecipientName2) & ","
+                    l_strCSVContents &= dblQNull(ld.RecipientAddr1) & ","
+                    l_strCSVContents &= dblQNull(ld.RecipientAddr2) & ","
+                    l_strCSVContents &= dblQNull(ld.RecipientCity) & ","
+                    l_strCSVContents &= dblQNull(ld.RecipientState) & ","
+                    l_strCSVContents &= dblQNull(ld.RecipientZip) & ","
+                    l_strCSVContents &= dblQNull(ld.SenderName1) & ","
+                    l_strCSVContents &= dblQNull(ld.SenderName2) & ","
+                    l_strCSVContents &= dblQNull(ld.SenderAddr1) & ","
+                    l_strCSVContents &= dblQNull(ld.SenderAddr2) & ","
+                    l_strCSVContents &= dblQNull(ld.SenderCity) & ","
+                    l_strCSVContents &= dblQNull(ld.SenderState) & ","
+                    l_strCSVContents &= dblQNull(ld.SenderZip) & ","
                     l_strCSVContents &= """" & ld.PageCount & ""","
                     l_strCSVContents &= """" & ld.MailType & ""","
                     l_strCSVContents &= """" & ld.CoverSheet & ""","
