@@ -631,39 +631,35 @@ Public Class LetterStream : Inherits Provider
         Public Sub New()
         End Sub
         Public Sub New(ByVal str As String)
-            Try
-                Dim xDoc As New XmlDocument
-                xDoc.LoadXml(str)
+            Dim xDoc As New XmlDocument
+            xDoc.LoadXml(str)
 
-                Dim xRoot As XmlElement
-                xRoot = xDoc.DocumentElement
+            Dim xRoot As XmlElement
+            xRoot = xDoc.DocumentElement
 
-                mMessageID = xRoot.Attributes.GetNamedItem("id").Value
-                xRoot = xRoot.FirstChild
-                mMessageType = xRoot.Attributes.GetNamedItem("type").Value
+            mMessageID = xRoot.Attributes.GetNamedItem("id").Value
+            xRoot = xRoot.FirstChild
+            mMessageType = xRoot.Attributes.GetNamedItem("type").Value
 
-                For Each xnode As System.Xml.XmlNode In xRoot.ChildNodes
-                    Select Case xnode.Name
-                        Case "code" : mCode = xnode.InnerText
-                        Case "details" : mDetails = xnode.InnerText
-                        Case "batch" : mBatch = xnode.InnerText
-                        Case "quantity" : mQuantity = xnode.InnerText
-                        Case "cost" : mCost = xnode.InnerText
-                        Case "doc"
-                            Dim nd As New LetterStream.Doc
-                            For Each xnodeSub As System.Xml.XmlNode In xnode.ChildNodes
-                                Select Case xnodeSub.Name
-                                    Case "id" : nd.ID = xnodeSub.InnerText
-                                    Case "job" : nd.Job = xnodeSub.InnerText
-                                    Case "tracking" : nd.Tracking = xnodeSub.InnerText
-                                End Select
-                            Next
-                            mDocs.Add(nd)
-                    End Select
-                Next
-            Catch ex As Exception
-                Throw
-            End Try
+            For Each xnode As System.Xml.XmlNode In xRoot.ChildNodes
+                Select Case xnode.Name
+                    Case "code" : mCode = xnode.InnerText
+                    Case "details" : mDetails = xnode.InnerText
+                    Case "batch" : mBatch = xnode.InnerText
+                    Case "quantity" : mQuantity = xnode.InnerText
+                    Case "cost" : mCost = xnode.InnerText
+                    Case "doc"
+                        Dim nd As New LetterStream.Doc
+                        For Each xnodeSub As System.Xml.XmlNode In xnode.ChildNodes
+                            Select Case xnodeSub.Name
+                                Case "id" : nd.ID = xnodeSub.InnerText
+                                Case "job" : nd.Job = xnodeSub.InnerText
+                                Case "tracking" : nd.Tracking = xnodeSub.InnerText
+                            End Select
+                        Next
+                        mDocs.Add(nd)
+                End Select
+            Next
         End Sub
 #End Region
 
@@ -686,38 +682,34 @@ Public Class LetterStream : Inherits Provider
         Public Sub New()
         End Sub
         Public Sub New(ByVal str As String)
-            Try
-                Dim xDoc As New XmlDocument
-                xDoc.LoadXml(str)
+            Dim xDoc As New XmlDocument
+            xDoc.LoadXml(str)
 
-                Dim xRoot As XmlElement
-                xRoot = xDoc.DocumentElement
+            Dim xRoot As XmlElement
+            xRoot = xDoc.DocumentElement
 
-                mMessageID = xRoot.Attributes.GetNamedItem("id").Value
-                xRoot = xRoot.FirstChild
-                mMessageType = xRoot.Attributes.GetNamedItem("type").Value
+            mMessageID = xRoot.Attributes.GetNamedItem("id").Value
+            xRoot = xRoot.FirstChild
+            mMessageType = xRoot.Attributes.GetNamedItem("type").Value
 
-                For Each xnode As System.Xml.XmlNode In xRoot.ChildNodes
-                    Select Case xnode.Name
-                        Case "job"
-                            For Each xnodeJob As XmlNode In xnode.Attributes.Cast(Of XmlNode)().Concat(xnode.ChildNodes.Cast(Of XmlNode)())
-                                With xnodeJob
-                                    Select Case .Name
-                                        Case "id" : mID = .InnerText
-                                        Case "code" : mCode = .InnerText
-                                        Case "status" : mStatus = .InnerText
-                                        Case "date" : mDate = .InnerText
-                                        Case "quantity", "qty" : mQuantity = .InnerText
-                                        Case "type" : mType = .InnerText
-                                        Case "batch" : mBatch = .InnerText
-                                    End Select
-                                End With
-                            Next
-                    End Select
-                Next
-            Catch ex As Exception
-                Throw
-            End Try
+            For Each xnode As System.Xml.XmlNode In xRoot.ChildNodes
+                Select Case xnode.Name
+                    Case "job"
+                        For Each xnodeJob As XmlNode In xnode.Attributes.Cast(Of XmlNode)().Concat(xnode.ChildNodes.Cast(Of XmlNode)())
+                            With xnodeJob
+                                Select Case .Name
+                                    Case "id" : mID = .InnerText
+                                    Case "code" : mCode = .InnerText
+                                    Case "status" : mStatus = .InnerText
+                                    Case "date" : mDate = .InnerText
+                                    Case "quantity", "qty" : mQuantity = .InnerText
+                                    Case "type" : mType = .InnerText
+                                    Case "batch" : mBatch = .InnerText
+                                End Select
+                            End With
+                        Next
+                End Select
+            Next
         End Sub
 
 
@@ -814,45 +806,40 @@ Public Class LetterStream : Inherits Provider
         Public Sub New(ByVal str As String)
             mJobs = New Generic.List(Of JobStatus)
 
-            Try
-                Dim xDoc As New XmlDocument
-                xDoc.LoadXml(str)
+            Dim xDoc As New XmlDocument
+            xDoc.LoadXml(str)
 
-                Dim xRoot As XmlElement
-                xRoot = xDoc.DocumentElement
+            Dim xRoot As XmlElement
+            xRoot = xDoc.DocumentElement
 
-                Dim messageID As String = xRoot.Attributes.GetNamedItem("id").Value
-                xRoot = xRoot.FirstChild
-                Dim messageType As String = xRoot.Attributes.GetNamedItem("type").Value
+            Dim messageID As String = xRoot.Attributes.GetNamedItem("id").Value
+            xRoot = xRoot.FirstChild
+            Dim messageType As String = xRoot.Attributes.GetNamedItem("type").Value
 
-                For Each xnode As System.Xml.XmlNode In xRoot.ChildNodes
-                    Select Case xnode.Name
-                        Case "job"
-                            Dim js As New LetterStream.JobStatus
-                            js.MessageID = messageID
-                            js.MessageType = messageType
-                            For Each xnodeJob As XmlNode In xnode.Attributes.Cast(Of XmlNode)().Concat(xnode.ChildNodes.Cast(Of XmlNode)())
-                                With xnodeJob
-                                    Select Case .Name
-                                        Case "id" : js.ID = .InnerText
-                                        Case "code" : js.Code = .InnerText
-                                        Case "status" : js.Status = .InnerText
-                                        Case "date" : js.Date = .InnerText
-                                        Case "quantity", "qty" : js.Quantity = .InnerText
-                                        Case "type" : js.Type = .InnerText
-                                        Case "batch" : js.Batch = .InnerText
-                                    End Select
-                                End With
-                            Next
+            For Each xnode As System.Xml.XmlNode In xRoot.ChildNodes
+                Select Case xnode.Name
+                    Case "job"
+                        Dim js As New LetterStream.JobStatus
+                        js.MessageID = messageID
+                        js.MessageType = messageType
+                        For Each xnodeJob As XmlNode In xnode.Attributes.Cast(Of XmlNode)().Concat(xnode.ChildNodes.Cast(Of XmlNode)())
+                            With xnodeJob
+                                Select Case .Name
+                                    Case "id" : js.ID = .InnerText
+                                    Case "code" : js.Code = .InnerText
+                                    Case "status" : js.Status = .InnerText
+                                    Case "date" : js.Date = .InnerText
+                                    Case "quantity", "qty" : js.Quantity = .InnerText
+                                    Case "type" : js.Type = .InnerText
+                                    Case "batch" : js.Batch = .InnerText
+                                End Select
+                            End With
+                        Next
 
-                            mJobs.Add(js)
+                        mJobs.Add(js)
 
-                    End Select
-                Next
-
-            Catch ex As Exception
-                Throw
-            End Try
+                End Select
+            Next
         End Sub
 
     End Class

@@ -41,18 +41,13 @@ Public Class OptimalOutsource
         End Sub
 
         Public Sub New(str As String)
-            Try
-                Dim s As New Web.Script.Serialization.JavaScriptSerializer
-                Dim a As Response = s.Deserialize(Of Response)(str)
-                Me.mmessage = a.message
-                Me.mportal_number = a.portal_number
-                Me.mcode = a.code
-                Me.mdescription = a.description
-                a = Nothing
-
-            Catch ex As Exception
-                Throw
-            End Try
+            Dim s As New Web.Script.Serialization.JavaScriptSerializer
+            Dim a As Response = s.Deserialize(Of Response)(str)
+            Me.mmessage = a.message
+            Me.mportal_number = a.portal_number
+            Me.mcode = a.code
+            Me.mdescription = a.description
+            a = Nothing
         End Sub
 
         Public Property message As Dictionary(Of String, Object)
