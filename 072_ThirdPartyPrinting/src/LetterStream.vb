@@ -695,20 +695,28 @@ Public Class LetterStream : Inherits Provider
             For Each xnode As System.Xml.XmlNode In xRoot.ChildNodes
                 Select Case xnode.Name
                     Case "job"
-                        For Each xnodeJob As XmlNode In xnode.Attributes.Cast(Of XmlNode)().Concat(xnode.ChildNodes.Cast(Of XmlNode)())
-                            With xnodeJob
-                                Select Case .Name
-                                    Case "id" : mID = .InnerText
-                                    Case "code" : mCode = .InnerText
-                                    Case "status" : mStatus = .InnerText
-                                    Case "date" : mDate = .InnerText
-                                    Case "quantity", "qty" : mQuantity = .InnerText
-                                    Case "type" : mType = .InnerText
-                                    Case "batch" : mBatch = .InnerText
-                                End Select
-                            End With
-                        Next
+                        ReadJob(xnode)
                 End Select
+            Next
+        End Sub
+
+        ''' <summary>
+        ''' Takes the job's fields from a job node, whether the reply gives them as attributes or
+        ''' as child elements.
+        ''' </summary>
+        Friend Sub ReadJob(ByVal xnode As XmlNode)
+            For Each xnodeJob As XmlNode In xnode.Attributes.Cast(Of XmlNode)().Concat(xnode.ChildNodes.Cast(Of XmlNode)())
+                With xnodeJob
+                    Select Case .Name
+                        Case "id" : mID = .InnerText
+                        Case "code" : mCode = .InnerText
+                        Case "status" : mStatus = .InnerText
+                        Case "date" : mDate = .InnerText
+                        Case "quantity", "qty" : mQuantity = .InnerText
+                        Case "type" : mType = .InnerText
+                        Case "batch" : mBatch = .InnerText
+                    End Select
+                End With
             Next
         End Sub
 
@@ -822,19 +830,7 @@ Public Class LetterStream : Inherits Provider
                         Dim js As New LetterStream.JobStatus
                         js.MessageID = messageID
                         js.MessageType = messageType
-                        For Each xnodeJob As XmlNode In xnode.Attributes.Cast(Of XmlNode)().Concat(xnode.ChildNodes.Cast(Of XmlNode)())
-                            With xnodeJob
-                                Select Case .Name
-                                    Case "id" : js.ID = .InnerText
-                                    Case "code" : js.Code = .InnerText
-                                    Case "status" : js.Status = .InnerText
-                                    Case "date" : js.Date = .InnerText
-                                    Case "quantity", "qty" : js.Quantity = .InnerText
-                                    Case "type" : js.Type = .InnerText
-                                    Case "batch" : js.Batch = .InnerText
-                                End Select
-                            End With
-                        Next
+                        js.ReadJob(xnode)
 
                         mJobs.Add(js)
 
