@@ -987,12 +987,12 @@ Public Class PagePerPage
                 Return False
             Else
                 Try
-                    If New JavaScriptSerializer().Deserialize(Of OrderResponse)(returnStr) Is Nothing Then Throw New FormatException("Empty order response")
+                    Response = New JavaScriptSerializer().Deserialize(Of OrderResponse)(returnStr)
+                    If Response Is Nothing Then Throw New FormatException("Empty order response")
                 Catch ex As Exception
                     OrderErrorMessage = "Unable to parse response - " & ex.Message
                     Return False
                 End Try
-                Response = New OrderResponse(returnStr)
                 Return True
             End If
         End Function
