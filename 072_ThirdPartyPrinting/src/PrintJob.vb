@@ -912,27 +912,21 @@ Public Class PrintJob
         ooOrder.fileName = sFilePath
 
         Try
-            ' verify we have an assignment
-            If pa IsNot Nothing Then
-                ' add options to the assignment
-                If options.Count > 0 Then pa.ProviderOptions = options
+            ' add options to the assignment
+            If options.Count > 0 Then pa.ProviderOptions = options
 
-                Dim transmitFileResponse = ooOrder.UploadFileToHOAMailers(hm, sFilePath, erMsg)
+            Dim transmitFileResponse = ooOrder.UploadFileToHOAMailers(hm, sFilePath, erMsg)
 
-                po.OrderNumber = transmitFileResponse
-                po.Order = ooOrder
+            po.OrderNumber = transmitFileResponse
+            po.Order = ooOrder
 
-                ' The record is saved after the upload returns, carrying its order number. A save
-                ' error is raised as ThirdPartyPrinterException and caught below, so the caller
-                ' gets False and the exception text.
-                po.Save(erMsg)
+            ' The record is saved after the upload returns, carrying its order number. A save
+            ' error is raised as ThirdPartyPrinterException and caught below, so the caller
+            ' gets False and the exception text.
+            po.Save(erMsg)
 
-                If Not erMsg.Length = 0 Then
-                    Throw New Caliber.Exceptions.ThirdPartyPrinterException(erMsg)
-                End If
-            Else
-                erMsg = "Unable to find a 3rd-Party printer for this print job type."
-                Return False
+            If Not erMsg.Length = 0 Then
+                Throw New Caliber.Exceptions.ThirdPartyPrinterException(erMsg)
             End If
         Catch ex As Exception
             erMsg = ex.ToString
