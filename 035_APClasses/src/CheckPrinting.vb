@@ -54,7 +54,6 @@ Public Class CheckPrinting
     ''' <summary>
     ''' Stays -1 until LoadRows finds the first column flagged visible.
     ''' </summary>
-    Private mFirstVisibleJColumn As Integer = -1
     ''' <summary>
     ''' Pages in order with page 1 first; DrawStub adds the rest.
     ''' </summary>
@@ -1244,10 +1243,9 @@ Public Class CheckPrinting
                             For jj As Integer = 0 To clstColumns.Items.Count - 1
                                 If clstColumns.GetItemChecked(jj) Then
                                     rows(rv - 1, cv) = GetRowData(inv, ili, clstColumns.Items(jj).ToString)
-                                    ' Each line is added to the total once, when the loop reaches
-                                    ' column mFirstVisibleJColumn. If that column is unchecked,
-                                    ' the line adds nothing.
-                                    If jj = mFirstVisibleJColumn Then
+                                    ' Each line is added to the total once, at the first printed
+                                    ' column.
+                                    If cv = 0 Then
                                         If ili.VendorCredit Then
                                             decTotal -= decNull(dr.Cells(6).Value, 0, True, Nothing)
 
@@ -1955,10 +1953,7 @@ Public Class CheckPrinting
         End Try
     End Sub
     ''' <summary>
-    ''' Same format as LoadHeaders. mFirstVisibleJColumn records the index of the first entry with a
-    ''' true flag, counted over all entries, and only while it is still -1, so it keeps that value
-    ''' for later calls on this instance. Every entry needs a colon: the flag check reads bArray(1)
-    ''' for every entry and throws for one without a colon. If no flag is true, the index is 0.
+    ''' Same format as LoadHeaders.
     ''' </summary>
     Private Sub LoadRows(ByVal str As String)
         MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "AP.Payments.CheckPrinting", New Object() {str}, False)
@@ -1972,12 +1967,8 @@ Public Class CheckPrinting
                 For i = 0 To aArray.Length - 1
                     Dim bArray() As String = aArray(i).Split(":")
                     If bArray.Length = 2 Then clstColumns.Items.Add(bArray(0), bNull(bArray(1), 0, True))
-                    If bNull(bArray(1), 0, True) And mFirstVisibleJColumn = -1 Then
-                        mFirstVisibleJColumn = i
-                    End If
                 Next
             End If
-            If mFirstVisibleJColumn = -1 Then mFirstVisibleJColumn = 0
         Catch ex As Exception
             MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), ex)
             Throw
