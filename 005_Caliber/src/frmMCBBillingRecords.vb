@@ -365,12 +365,13 @@ Public Class frmMCBBillingRecords
                 If delete = MsgBoxResult.Yes Then
                     ' The deleted flag is set on the record object and saved. The row leaves the
                     ' grid only when Save reports success.
-                    DirectCast(dgMain.SelectedRows(0).Tag, MCBClasses.MCBBillingRecord).IsDeleted = True
-                    If DirectCast(dgMain.SelectedRows(0).Tag, MCBClasses.MCBBillingRecord).Save(err) Then
+                    Dim br As MCBClasses.MCBBillingRecord = DirectCast(dgMain.SelectedRows(0).Tag, MCBClasses.MCBBillingRecord)
+                    br.IsDeleted = True
+                    If br.Save(err) Then
                         dgMain.RemoveRow(dgMain.SelectedRows(0))
                         dgMain.ClearSelection()
                     Else
-                        DirectCast(dgMain.SelectedRows(0).Tag, MCBClasses.MCBBillingRecord).IsDeleted = False
+                        br.IsDeleted = False
                     End If
                 End If
             End If
