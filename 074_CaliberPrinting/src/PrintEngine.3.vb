@@ -48,7 +48,8 @@ Partial Public Class PrintEngine
                     ' recipient query and also writes AccountNumber back onto the caller's job
                     ' item.
                     sql = "EXEC GetViolationPrintInfo " & iNull(pj.ID, 1, True) & ", " & iNull(pj.ActionID, 1, True)
-                    If DT.SelectFill(sql, "PrintInfo", dsPrintInfo, erMsg) Then
+                    Dim qryErr As String = ""
+                    If DT.SelectFill(sql, "PrintInfo", dsPrintInfo, qryErr) Then
                         If dsPrintInfo.Tables("PrintInfo") IsNot Nothing AndAlso dsPrintInfo.Tables("PrintInfo").Rows.Count > 0 Then
                             drPrintInfo = dsPrintInfo.Tables("PrintInfo").Rows(0)
                             lUnitID = iNull(drPrintInfo("UnitAccountID"), 0, True)
@@ -56,12 +57,12 @@ Partial Public Class PrintEngine
                             bHasViolationInfo = True
                         End If
                     Else
-                        If erMsg <> "" Then
-                            Call New ErrorReporting.PrintErrors().LogPrintError(Enums.ObjectTypes.Unit_Account, pj.TemplateID, ErrorReporting.Enums.PrintingErrors.PrintingRuntimeError, erMsg, "", gUsr.RefID, DT)
+                        If qryErr <> "" Then
+                            Call New ErrorReporting.PrintErrors().LogPrintError(Enums.ObjectTypes.Unit_Account, pj.TemplateID, ErrorReporting.Enums.PrintingErrors.PrintingRuntimeError, qryErr, "", gUsr.RefID, DT)
                             If erMsg = "" Then
-                                erMsg = erMsg
+                                erMsg = qryErr
                             Else
-                                erMsg = erMsg & "|" & erMsg
+                                erMsg = erMsg & "|" & qryErr
                             End If
                         End If
                     End If
@@ -83,7 +84,8 @@ Partial Public Class PrintEngine
                 'get recipient information
                 Try
                     sql = "EXEC GetViolationLetterRecipients " & iNull(lUnitID, 1, True)
-                    If DT.SelectFill(sql, "RecipientInfo", dsRecipients, erMsg) Then
+                    Dim qryErr As String = ""
+                    If DT.SelectFill(sql, "RecipientInfo", dsRecipients, qryErr) Then
                         ' An empty table still counts as having recipients; the loop then produces
                         ' nothing and the alert is raised below.
                         If dsRecipients.Tables("RecipientInfo") IsNot Nothing Then
@@ -91,12 +93,12 @@ Partial Public Class PrintEngine
                             bHasRecipients = True
                         End If
                     Else
-                        If erMsg <> "" Then
-                            Call New ErrorReporting.PrintErrors().LogPrintError(Enums.ObjectTypes.Unit_Account, pj.TemplateID, ErrorReporting.Enums.PrintingErrors.PrintingRuntimeError, erMsg, "", gUsr.RefID, DT)
+                        If qryErr <> "" Then
+                            Call New ErrorReporting.PrintErrors().LogPrintError(Enums.ObjectTypes.Unit_Account, pj.TemplateID, ErrorReporting.Enums.PrintingErrors.PrintingRuntimeError, qryErr, "", gUsr.RefID, DT)
                             If erMsg = "" Then
-                                erMsg = erMsg
+                                erMsg = qryErr
                             Else
-                                erMsg = erMsg & "|" & erMsg
+                                erMsg = erMsg & "|" & qryErr
                             End If
                         End If
                     End If
