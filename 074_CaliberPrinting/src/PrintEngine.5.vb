@@ -353,10 +353,10 @@ Partial Public Class PrintEngine
                                     ' so 200 pixels becomes 3000. With a caption, the picture and
                                     ' caption go into a nested table, and an outer row is opened
                                     ' only when the field is not already inside a table.
-                                    tblStart = "{" & IIf(isInsideTable = False, "\trowd\trql\cellx" & (nWidth * 15) & "\intbl\itap1", "") & "\intbl\itap2{\pict\picscalex100\picscaley100\" & (nWidth * 15) & "\pich" & (nHeight * 15) & "\picwgoal" & (nWidth * 15) & "\pichgoal" & (nHeight * 15) & "\jpegblip"
+                                    tblStart = "{" & IIf(isInsideTable = False, "\trowd\trql\cellx" & (nWidth * 15) & "\intbl\itap1", "") & "\intbl\itap2{\pict\picscalex100\picscaley100\picw" & (nWidth * 15) & "\pich" & (nHeight * 15) & "\picwgoal" & (nWidth * 15) & "\pichgoal" & (nHeight * 15) & "\jpegblip"
                                     tblEnd = "}{\nestcell{\nonesttables\par}\pard}{\*\nesttableprops \trowd\trqc\cellx" & (nWidth * 15) & "\nestrow}\intbl\itap2\qc{\fs12{" & p.Caption & "}}{\nestcell{\nonesttables\par}\pard}{\*\nesttableprops \trowd\trqc\cellx" & (nWidth * 15) & "\nestrow}" & IIf(isInsideTable = False, "\intbl\itap1\cell\row\pard\itap0", "") & "}"
                                 Else
-                                    tblStart = "{\pict\picscalex100\picscaley100\" & (nWidth * 15) & "\pich" & (nHeight * 15) & "\picwgoal" & (nWidth * 15) & "\pichgoal" & (nHeight * 15) & "\jpegblip"
+                                    tblStart = "{\pict\picscalex100\picscaley100\picw" & (nWidth * 15) & "\pich" & (nHeight * 15) & "\picwgoal" & (nWidth * 15) & "\pichgoal" & (nHeight * 15) & "\jpegblip"
                                     tblEnd = "}"
                                 End If
 
@@ -442,14 +442,16 @@ Partial Public Class PrintEngine
                 ' just below.
                 Dim newPrintDocument = New PrintDocument(ObjectTypes.MaintenanceCompanyInvoice, "", Nothing, CInt(pj.ID), CInt(iso.xNullFunctions.iNull(r("DeliveryMethod"), 0, True)), pj, tmpFilePath.FullPath, csv, False)
                 Try
-                    ' If writing the file fails, the document is not queued, but the function
-                    ' still returns True.
+                    ' If writing the file fails, the document is not queued and the function
+                    ' returns False.
                     tmpFilePath.TryCreateFile(cRTF)
                     mDocuments.Add(newPrintDocument)
                 Catch ex As Exception
                     Dim PrintErrors = New PrintErrors
                     PrintErrors.LogPrintError(ObjectTypes.MaintenanceCompanyInvoicePrintLetter, pj.TemplateID, PrintingErrors.DatasourceFailure, "Path: " & tmpFilePath.FullPath & " " & vbCrLf & ex.ToString, ex.StackTrace, gUsr.RefID, DT)
                     MsgBox("Path:  " & tmpFilePath.FullPath & vbCrLf & vbCrLf & "Error:  " & ex.Message)
+                    If eMsg = "" Then eMsg = ex.Message Else eMsg = eMsg & "|" & ex.Message
+                    Return False
                 End Try
 
                 Return True
