@@ -189,7 +189,7 @@ Partial Public Class PrintEngine
                     End If
                 End If
                 ' The template name is recorded on the step before the load result is checked.
-                [aS].TemplateName = T.Name
+                If T IsNot Nothing Then [aS].TemplateName = T.Name
 
                 If Not LoadedTemplate Then
                     If (eMsg = "") Then
@@ -279,6 +279,7 @@ Partial Public Class PrintEngine
                                                     Else
                                                         Dim PE As New PrintErrors
                                                         PE.LogPrintError(ObjectTypes.Photos, pj.TemplateID, PrintingErrors.ImageNotLoaded, "Failure loading pictrue - DT.DownloadObject: " & vbCrLf & tEmsg, "", gUsr.RefID, DT)
+                                                        Continue For
                                                     End If
                                                 End If
 
@@ -312,13 +313,13 @@ Partial Public Class PrintEngine
                                                     ' in nested table cells with the caption below it.
                                                     ' When the code is not already in a table, an outer
                                                     ' one-cell row is opened here and closed in PicEnd.
-                                                    Caption = "{" & IIf(bFCinsideTable = False, "\trowd\trql\cellx" & (PICT_X * 15) & "\intbl\itap1", "") & "\intbl\itap2{\pict\picscalex100\picscaley100\" & (PICT_X * 15) & "\pich" & (PICT_Y * 15) & "\picwgoal" & PICT_X * 15 & "\pichgoal" & PICT_Y * 15 & "\jpegblip"
+                                                    Caption = "{" & IIf(bFCinsideTable = False, "\trowd\trql\cellx" & (PICT_X * 15) & "\intbl\itap1", "") & "\intbl\itap2{\pict\picscalex100\picscaley100\picw" & (PICT_X * 15) & "\pich" & (PICT_Y * 15) & "\picwgoal" & PICT_X * 15 & "\pichgoal" & PICT_Y * 15 & "\jpegblip"
                                                     PicEnd = "}{\nestcell{\nonesttables\par}\pard}{\*\nesttableprops " &
                                                                 "\trowd\trqc\cellx" & PICT_X * 15 & "\nestrow}" &
-                                                                "\intbl\itap2\qc{\fs12{" & P.Caption & "}}{\nestcell{\nonesttables\par}\pard}{\*\nesttableprops " &
+                                                                "\intbl\itap2\qc{\fs12{" & P.Caption.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}") & "}}{\nestcell{\nonesttables\par}\pard}{\*\nesttableprops " &
                                                                 "\trowd\trqc\cellx" & PICT_X * 15 & "\nestrow}" & IIf(bFCinsideTable = False, "\intbl\itap1\cell\row\pard\itap0", "") & "}"
                                                 Else
-                                                    Caption = "{\pict\picscalex100\picscaley100\" & (PICT_X * 15) & "\pich" & (PICT_Y * 15) & "\picwgoal" & (PICT_X * 15) & "\pichgoal" & (PICT_Y * 15) & "\jpegblip"
+                                                    Caption = "{\pict\picscalex100\picscaley100\picw" & (PICT_X * 15) & "\pich" & (PICT_Y * 15) & "\picwgoal" & (PICT_X * 15) & "\pichgoal" & (PICT_Y * 15) & "\jpegblip"
 
                                                     PicEnd = "} "
                                                 End If
@@ -405,14 +406,16 @@ Partial Public Class PrintEngine
                                             PICT_X = (theImage.Width / theImage.Height) * PICT_Y
                                         End If
 
+                                        theImage.Dispose()
+                                        ms.Dispose()
                                         If LogoCaption <> "" Then
-                                            Caption = "{" & IIf(bFCinsideTable = False, "\trowd\trql\cellx" & (PICT_X * 15) & "\intbl\itap1", "") & "\intbl\itap2{\pict\picscalex100\picscaley100\" & (PICT_X * 15) & "\pich" & (PICT_Y * 15) & "\picwgoal" & PICT_X * 15 & "\pichgoal" & PICT_Y * 15 & "\jpegblip"
+                                            Caption = "{" & IIf(bFCinsideTable = False, "\trowd\trql\cellx" & (PICT_X * 15) & "\intbl\itap1", "") & "\intbl\itap2{\pict\picscalex100\picscaley100\picw" & (PICT_X * 15) & "\pich" & (PICT_Y * 15) & "\picwgoal" & PICT_X * 15 & "\pichgoal" & PICT_Y * 15 & "\jpegblip"
                                             PicEnd = "}{\nestcell{\nonesttables\par}\pard}{\*\nesttableprops " &
                                                         "\trowd\trqc\cellx" & PICT_X * 15 & "\nestrow}" &
                                                         "\intbl\itap2\qc{\fs12{" & LogoCaption & "}}{\nestcell{\nonesttables\par}\pard}{\*\nesttableprops " &
                                                         "\trowd\trqc\cellx" & PICT_X * 15 & "\nestrow}" & IIf(bFCinsideTable = False, "\intbl\itap1\cell\row\pard\itap0", "") & "}"
                                         Else
-                                            Caption = "{\pict\picscalex100\picscaley100\" & (PICT_X * 15) & "\pich" & (PICT_Y * 15) & "\picwgoal" & (PICT_X * 15) & "\pichgoal" & (PICT_Y * 15) & "\jpegblip"
+                                            Caption = "{\pict\picscalex100\picscaley100\picw" & (PICT_X * 15) & "\pich" & (PICT_Y * 15) & "\picwgoal" & (PICT_X * 15) & "\pichgoal" & (PICT_Y * 15) & "\jpegblip"
                                             ' The logo closes with no trailing space, unlike
                                             ' pictures, which are followed by a space.
                                             PicEnd = "}"
