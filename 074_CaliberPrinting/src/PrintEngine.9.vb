@@ -197,6 +197,10 @@ Partial Public Class PrintEngine
                                         memStream2 = Nothing
 
                                         GCwrap.Collect()
+                                    Else
+                                        If eMsg = "" Then eMsg = eMsg2 Else eMsg &= "|" & eMsg2
+                                        eMsg2 = ""
+                                        Continue For
                                     End If
                                 End If
 
@@ -230,10 +234,10 @@ Partial Public Class PrintEngine
                                       Not IsInsideTable,
                                       "\trowd\trql\cellx" & picWidth * 15 & "\intbl\itap1",
                                        ""
-                                      ) & "\intbl\itap2{\pict\picscalex100\picscaley100\" & picWidth * 15 & "\pich" & picHeight * 15 & "\picwgoal" & picWidth * 15 & "\pichgoal" & picHeight * 15 & "\jpegblip"
+                                      ) & "\intbl\itap2{\pict\picscalex100\picscaley100\picw" & picWidth * 15 & "\pich" & picHeight * 15 & "\picwgoal" & picWidth * 15 & "\pichgoal" & picHeight * 15 & "\jpegblip"
                                     strFormatEnd = "}{\nestcell{\nonesttables\par}\pard}{\*\nesttableprops \trowd\trqc\cellx" & picWidth * 15 & "\nestrow}" &
                                            "\intbl\itap2\qc" &
-                                           "{\fs12{" & Picture.Caption & "}}" &
+                                           "{\fs12{" & Picture.Caption.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}") & "}}" &
                                                 "{\nestcell{\nonesttables\par}\pard}{\*\nesttableprops \trowd\trqc\cellx" & picWidth * 15 & "\nestrow}" &
                                                IIf(
                                                     Not IsInsideTable,
@@ -242,7 +246,7 @@ Partial Public Class PrintEngine
                                                 ) &
                                                 "}"
                                 Else
-                                    strFormatBegin = "{\pict\picscalex100\picscaley100\" & picWidth * 15 & "\pich" & picHeight * 15 & "\picwgoal" & picWidth * 15 & "\pichgoal" & picHeight * 15 & "\jpegblip"
+                                    strFormatBegin = "{\pict\picscalex100\picscaley100\picw" & picWidth * 15 & "\pich" & picHeight * 15 & "\picwgoal" & picWidth * 15 & "\pichgoal" & picHeight * 15 & "\jpegblip"
                                     strFormatEnd = "} "
                                 End If
 
