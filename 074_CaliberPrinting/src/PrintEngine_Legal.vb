@@ -501,12 +501,14 @@ Partial Public Class PrintEngine
                                                     maxHeight = c.MaxHeight
                                                     maxWidth = (CDbl(loImage.Width) / CDbl(loImage.Height)) * maxHeight
                                                 End If
+                                                loImage.Dispose()
+                                                strm.Dispose()
 
                                                 ' Pixel sizes are multiplied by 15 to get twips (15
                                                 ' twips per pixel at 96 dpi). For example, 200 px
                                                 ' becomes 3000. This value is overwritten by the
                                                 ' shape wrapper built below.
-                                                paddingStartPict = "{\pict\picscalex100\picscaley100\" & (maxWidth * 15) & _
+                                                paddingStartPict = "{\pict\picscalex100\picscaley100\picw" & (maxWidth * 15) & _
                                                     "\pich" & (maxHeight * 15) & "\picwgoal" & (maxWidth * 15) & "\pichgoal" & _
                                                     (maxHeight * 15) & "\jpegblip"
 
@@ -574,7 +576,7 @@ Partial Public Class PrintEngine
                                                     "{\sp{\sn fLockVerticies}{\sv 0}}" & _
                                                     "{\sp{\sn fLockAgainstGrouping}{\sv 0}}" & _
                                                     "{\sp{\sn pib}{\sv " & _
-                                                    "{\pict\picscalex100\picscaley100\" & _
+                                                    "{\pict\picscalex100\picscaley100\picw" & _
                                                     (maxWidth * 15) & "\pich" & (maxHeight * 15) & "\picwgoal" & (maxWidth * 15) & _
                                                     "\pichgoal" & (maxHeight * 15) & "\jpegblip"
 
@@ -617,10 +619,14 @@ Partial Public Class PrintEngine
                                             Else
                                                 Dim pte As New ErrorReporting.PrintErrors
                                                 pte.LogPrintError(AlmeVo.Enums.ObjectTypes.Print_Template, pj.TemplateID, ErrorReporting.Enums.PrintingErrors.Query_Issue, s, "", gUsr.RefID, Globals.DT)
+                                                eMsg = If(eMsg <> "", eMsg & "|" & s, s)
+                                                Return False
                                             End If
                                         Catch ex As Exception
                                             Dim pte As New ErrorReporting.PrintErrors
                                             pte.LogPrintError(AlmeVo.Enums.ObjectTypes.Print_Template, pj.TemplateID, ErrorReporting.Enums.PrintingErrors.Query_Issue, ex.ToString, ex.StackTrace, gUsr.RefID, Globals.DT)
+                                            eMsg = If(eMsg <> "", eMsg & "|" & ex.Message, ex.Message)
+                                            Return False
                                         End Try
                                     ElseIf c.IsImage Then
                                         ' Image bytes come from the account row column named after
@@ -657,11 +663,13 @@ Partial Public Class PrintEngine
                                                 maxHeight = c.MaxHeight
                                                 maxWidth = (CDbl(loImage.Width) / CDbl(loImage.Height)) * maxHeight
                                             End If
+                                            loImage.Dispose()
+                                            strm.Dispose()
 
                                             If postImageString <> "" Then
                                                 paddingStartPict = _
                                                     "{" & IIf(Not inTable, "\trowd\trql\cellx" & (maxWidth * 15) & "\intbl\itap1", "") & "\intbl\itap2" & _
-                                                    "{\pict\picscalex100\picscaley100\" & _
+                                                    "{\pict\picscalex100\picscaley100\picw" & _
                                                     (maxWidth * 15) & "\pich" & (maxHeight * 15) & "\picwgoal" & (maxWidth * 15) & _
                                                     "\pichgoal" & (maxHeight * 15) & "\jpegblip"
 
@@ -676,7 +684,7 @@ Partial Public Class PrintEngine
                                                     "}"
                                             Else
                                                 paddingStartPict = _
-                                                    "{\pict\picscalex100\picscaley100\" & _
+                                                    "{\pict\picscalex100\picscaley100\picw" & _
                                                     (maxWidth * 15) & "\pich" & (maxHeight * 15) & "\picwgoal" & (maxWidth * 15) & _
                                                     "\pichgoal" & (maxHeight * 15) & "\jpegblip"
 
