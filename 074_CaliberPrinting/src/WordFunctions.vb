@@ -492,6 +492,10 @@ Module WordFunctions
         For i As Integer = 0 To LineColl.Length - 1
             Dim BeforeSpacer As String = ""
             Dim AfterSpacer As String = ""
+            ' A line with no merge field is typed as plain text.
+            If Not (LineColl(i).Contains("[") And LineColl(i).Contains("]")) And LineColl(i).Replace(vbCr, "") <> "" Then
+                Selection.TypeText(LineColl(i).Replace(vbCr, ""))
+            End If
             ' Each pass takes the first bracketed token, and any text between two fields becomes
             ' the \b text of the next field. Example: "[City], [State] [ZipCode]" gives City with
             ' no switches, State with \b ", " and ZipCode with \b " ".
