@@ -17,6 +17,9 @@ Module Functions
 
         SQL = "SELECT GroupName, ParentID, ParentType FROM Groups WHERE GroupID = " & GroupID
         DT.SelectFill(SQL, "G", GroupHierDS, TempErrMsg)
+        If TempErrMsg <> "" Then
+            Throw New Exception(TempErrMsg)
+        End If
 
         For Each TR As DataRow In GroupHierDS.Tables("G").Rows
             ' A ParentType above zero means the group has a parent to prefix.
