@@ -174,6 +174,10 @@ Partial Public Class frmDXMain
                 Me.fStatus.Close()
             End If
 
+            If e.Error IsNot Nothing Then
+                MsgBox(e.Error.Message, MsgBoxStyle.Exclamation, gBrandName)
+            End If
+
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod(), ex)
             Throw
@@ -218,10 +222,13 @@ Partial Public Class frmDXMain
             Dim sql As String = ""
 
             sql = "EXEC [LoadVendors]"
-            DT.SelectFill(sql, "V", dsVend, strError)
+            If DT.SelectFill(sql, "V", dsVend, strError) = False Then
+                MsgBox(strError, MsgBoxStyle.Exclamation, gBrandName)
+                Exit Sub
+            End If
 
             sql = "EXEC [LoadAllVendorInsurance]"
-            ' Only the insurance load's result is checked. On failure the user sees the error and
+            ' Both loads' results are checked. On failure the user sees the error and
             ' the method returns without rebuilding anything.
             If DT.SelectFill(sql, "VI", dsVend, strError) = False Then
                 MsgBox(strError, MsgBoxStyle.Exclamation, gBrandName)
@@ -270,7 +277,7 @@ Partial Public Class frmDXMain
 
             ' Nothing is passed here because the selection is restored from mCurVendor, not from
             ' the node argument.
-            LoadVendorList(Nothing)
+            Me.Invoke(New Action(Of DevExpress.XtraTreeList.Nodes.TreeListNode)(AddressOf LoadVendorList), New Object() {Nothing})
         Catch ex As Exception
             LoggingService.MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod(), ex)
             Throw
@@ -356,9 +363,10 @@ Partial Public Class frmDXMain
             For Each vend As Vendor In aVendors
                 Dim node As DevExpress.XtraTreeList.Nodes.TreeListNode = Nothing
 
-                ' A parent node is created only when no node with this CompanyName is found. Later
-                ' vendors with the same CompanyName attach to the existing parent.
-                node = tvMain.FindNodeByFieldValue("CompanyName", vend.CompanyName)
+                ' A parent node is created only when no node shows this parent caption in the tree's
+                ' one column (CompanyDisplayName). Later vendors with the same caption attach to the
+                ' existing parent.
+                node = tvMain.FindNodeByFieldValue("CompanyDisplayName", IIf(vend.DBA <> "", vend.DBA, vend.CompanyName))
 
                 If node Is Nothing Then
                     ' The parent caption uses DBA when it is non-empty and CompanyName otherwise.
