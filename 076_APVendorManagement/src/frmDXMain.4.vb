@@ -7,6 +7,15 @@ Imports Common_Objects
 Partial Public Class frmDXMain
     Inherits DevExpress.XtraEditors.XtraForm
 
+    Private mStrikeoutFont As Drawing.Font
+
+    Private Function GetStrikeoutFont(ByVal baseFont As Drawing.Font) As Drawing.Font
+        If mStrikeoutFont Is Nothing OrElse mStrikeoutFont.Name <> baseFont.Name OrElse mStrikeoutFont.Size <> baseFont.Size OrElse mStrikeoutFont.Unit <> baseFont.Unit Then
+            mStrikeoutFont = New Drawing.Font(baseFont, FontStyle.Strikeout)
+        End If
+        Return mStrikeoutFont
+    End Function
+
 
     Private Sub PopulateSearchableTaxIDs()
 
@@ -83,7 +92,7 @@ Partial Public Class frmDXMain
                     Dim oDC As DataColumn
                     oDC = mDT.Columns(mVSSettings.ColumnList(J))
                     If oDC Is Nothing = False Then
-                        oDC.SetOrdinal(J)
+                        oDC.SetOrdinal(Math.Min(J, mDT.Columns.Count - 1))
                     End If
                 Next
 
@@ -125,15 +134,14 @@ Partial Public Class frmDXMain
             ' skipped load.
             lblRows.Text = "Rows = " & Me.gvMain.RowCount
 
-            'Column Persist
-            Me.bSuspendColumnPersist = False
-
         Catch ex As Exception
             Call LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), _
                                                        ex _
                                                       )
             Throw
         Finally
+            'Column Persist
+            Me.bSuspendColumnPersist = False
             Call sW.Stop()
             Call LoggingService.MethodTimeLogger.Log(MethodBase.GetCurrentMethod(), _
                                                      sW.ElapsedMilliseconds, _
@@ -510,8 +518,8 @@ Partial Public Class frmDXMain
             ' too.
             If Me.bIsLoading Then Exit Sub
 
-            ' The cursor is reset only on the normal path below. An exception leaves the wait
-            ' cursor in place.
+            ' The cursor is reset on the normal path below and also when an exception is
+            ' raised.
             Me.Cursor = Cursors.WaitCursor
             Cursor.Show()
             Application.DoEvents()
@@ -570,6 +578,7 @@ Partial Public Class frmDXMain
             Call LoggingService.MethodTimeLogger.Fault(MethodBase.GetCurrentMethod(), _
                                                        ex _
                                                       )
+            Me.Cursor = Cursors.Default
             Throw
         Finally
             Call sW.Stop()
@@ -623,8 +632,8 @@ Partial Public Class frmDXMain
             If Not v Is Nothing Then
                 If Not v.IsActive Then
                     ' The two styles stack, so an inactive vendor with expired insurance is both
-                    ' struck out and red. A new Font is built on every draw.
-                    e.Appearance.Font = New Drawing.Font(e.Appearance.Font, FontStyle.Strikeout)
+                    ' struck out and red. The strikeout Font is cached and reused between draws.
+                    e.Appearance.Font = GetStrikeoutFont(e.Appearance.Font)
                 End If
 
                 If v.VendorHasExpiredInsurance Then
