@@ -49,6 +49,10 @@ Partial Public Class frmDXMain
 
 				'Delete the record
 				mCurVendor.Delete(sRetMsg)
+				If sRetMsg <> "" Then
+					MsgBox(sRetMsg, Microsoft.VisualBasic.MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+					Exit Sub
+				End If
 
 				' Both lists are pruned before mCurVendor is cleared, because Remove needs the
 				' same object reference.
@@ -466,6 +470,7 @@ Partial Public Class frmDXMain
 
 			' The report needs a focused vendor.
 			If tvMain.FocusedNode Is Nothing Then Exit Sub
+			If mCurVendor Is Nothing Then Exit Sub
 
 			' The title is "CompanyName - Location", or just CompanyName when Location is blank.
 			' For example, "Supply Co" with location "North" becomes "Supply Co - North".
