@@ -219,9 +219,9 @@ Partial Public Class frmDXMain
         Try
             'First see if we currently have a vendor selected and no filter set
             Dim bFocus As Boolean
-            ' A focused handle of zero or more is a data row, which means the user has moved into
-            ' the results. In that case the panel stays open.
-            bFocus = (gvMain.FocusedRowHandle >= 0)
+            ' When the grid holds focus on a data row (handle zero or more), the user has moved
+            ' into the results. In that case the panel stays open.
+            bFocus = (gvMain.FocusedRowHandle >= 0 AndAlso gvMain.GridControl.ContainsFocus)
 
             'Next, double check that no controls on panel are focused
             If bFocus = False Then
@@ -459,19 +459,20 @@ Partial Public Class frmDXMain
         MethodTimeLogger.Enter(GetType(frmDXMain).GetMethod(NameOf(pbGear_Click), Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {GetType(Object), GetType(EventArgs)}, Nothing), "AP.Manage Vendors", New Object() {sender, e}, False)
         Dim swTimer As Stopwatch = Stopwatch.StartNew()
         Try
-            Dim frm As New frmConfigureVendorSearch(Me.Name)
+            Using frm As New frmConfigureVendorSearch(Me.Name)
 
-            ' Only an OK result replaces the settings. The search area is rebuilt before Search,
-            ' so the filter uses just the boxes that are now visible.
-            If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
-                mVSSettings = frm.Settings
-                gcMain.Text = "Loading data.  Please wait..."
-                ConfigureSearchArea()
-                LoadDataGrid()
-                gcMain.Text = ""
-                ' Re-running the search applies the text already typed to the freshly loaded grid.
-                Search()
-            End If
+                ' Only an OK result replaces the settings. The search area is rebuilt before Search,
+                ' so the filter uses just the boxes that are now visible.
+                If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+                    mVSSettings = frm.Settings
+                    gcMain.Text = "Loading data.  Please wait..."
+                    ConfigureSearchArea()
+                    LoadDataGrid()
+                    gcMain.Text = ""
+                    ' Re-running the search applies the text already typed to the freshly loaded grid.
+                    Search()
+                End If
+            End Using
         Catch ex As Exception
             MethodTimeLogger.Fault(GetType(frmDXMain).GetMethod(NameOf(pbGear_Click), Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {GetType(Object), GetType(EventArgs)}, Nothing), ex)
             Throw
