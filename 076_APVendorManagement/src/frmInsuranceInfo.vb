@@ -212,10 +212,9 @@ Public Class frmInsuranceInfo
             End If
 
             If dpExpire.Checked Then
-                ' The date is joined with a fixed time and converted back to a Date using the
-                ' current culture. The expiry is stored as the last second of the chosen day, so
-                ' that whole day counts as covered.
-                .ExpirationDate = dpExpire.Value.ToShortDateString & " 11:59:59 PM"
+                ' The time is set on the chosen date directly. The expiry is stored as the last
+                ' second of the chosen day, so that whole day counts as covered.
+                .ExpirationDate = dpExpire.Value.Date.AddDays(1).AddSeconds(-1)
             Else
                 .ExpirationDate = dNull(Nothing)
             End If
@@ -247,6 +246,11 @@ Public Class frmInsuranceInfo
                     strSQL = "INSERT INTO InsuranceTypes (InsuranceType) VALUES (" & sNull(cboInsuranceTypes.Text, 1) & ")"
 
                     DT.InsertUnique(strSQL, strError, iTypeID)
+
+                    If strError <> "" OrElse iTypeID = 0 Then
+                        MsgBox(strError)
+                        Exit Sub
+                    End If
 
                     .InsuranceTypeID = iTypeID
                     .InsuranceType = cboInsuranceTypes.Text
@@ -292,9 +296,9 @@ Public Class frmInsuranceInfo
 
     Private Sub btnManageTypes_Click(sender As System.Object, e As System.EventArgs) Handles btnManageTypes.Click
 
-        With New FrmManageInsuranceTypes
-            .ShowDialog()
-        End With
+        Using frm As New FrmManageInsuranceTypes
+            frm.ShowDialog()
+        End Using
 
         ' Reloading clears the list, so the selection is restored from the record's saved type ID.
         ' A new record gets no selection.
