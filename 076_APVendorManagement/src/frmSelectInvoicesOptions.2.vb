@@ -170,6 +170,7 @@ Partial Public Class frmSelectInvoicesOptions
                     itm.Tag = dr
                     If bDefault Then
                         bCheck = True
+                        mSettings.ClientList.Add(CInt(itm.Value))
                     Else
                         bCheck = mSettings.ClientList.Contains(CInt(itm.Value))
                     End If
