@@ -40,45 +40,45 @@ Partial Public Class frmSelectInvoicesOptions
                 dt_End = CStr(dt_Start) & " 11:59:59 PM"
             Case "rdThisWeek"
                 dt_All = False
-                dt_Start = DateAdd(DateInterval.Day, -Weekday(Now, FirstDayOfWeek.Sunday), Now).ToShortDateString
+                dt_Start = DateAdd(DateInterval.Day, 1 - Weekday(Now, FirstDayOfWeek.Sunday), Now).ToShortDateString
                 ' The end is the start plus six days. A start of 3/10 gives an end of 3/16
                 ' 11:59:59 PM.
                 dt_End = CStr(DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Day, 7, dt_Start))) & " 11:59:59 PM"
             Case "rdLastWeek"
                 dt_All = False
-                dt_Start = DateAdd(DateInterval.Day, -7, DateAdd(DateInterval.Day, -Weekday(Now, FirstDayOfWeek.Sunday), Now)).ToShortDateString
+                dt_Start = DateAdd(DateInterval.Day, -7, DateAdd(DateInterval.Day, 1 - Weekday(Now, FirstDayOfWeek.Sunday), Now)).ToShortDateString
                 dt_End = CStr(DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Day, 7, dt_Start))) & " 11:59:59 PM"
             Case "rdThisMonth"
                 dt_All = False
-                dt_Start = CDate(CStr(Now.Month) & "/1/" & CStr(Now.Year)).ToShortDateString
+                dt_Start = New Date(Now.Year, Now.Month, 1).ToShortDateString
                 ' The end is the first of the next month minus one day. A start of 2/1 gives an
                 ' end of 2/28 or 2/29.
                 dt_End = CStr(DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Month, 1, dt_Start))) & " 11:59:59 PM"
             Case "rdLastMonth"
                 dt_All = False
-                dt_Start = DateAdd(DateInterval.Month, -1, CDate(Now.Month & "/1/" & Now.Year)).ToShortDateString
+                dt_Start = DateAdd(DateInterval.Month, -1, New Date(Now.Year, Now.Month, 1)).ToShortDateString
                 dt_End = CStr(DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Month, 1, dt_Start))) & " 11:59:59 PM"
             Case "rdThisQuarter"
                 dt_All = False
                 ' Choose maps the month to the first month of its quarter. May (5) gives 4, so the
                 ' start is 4/1.
-                dt_Start = CDate(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10) & "/1/" & Now.Year).ToShortDateString
+                dt_Start = New Date(Now.Year, CInt(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10)), 1).ToShortDateString
                 ' A start of 4/1 plus one quarter is 7/1, minus one day gives 6/30.
                 dt_End = CStr(DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Quarter, 1, dt_Start))) & " 11:59:59 PM"
             Case "rdLastQuarter"
                 dt_All = False
                 ' DateAdd carries into the previous year. In February the current quarter starts
                 ' 1/1, so the start becomes 10/1 of last year.
-                dt_Start = DateAdd(DateInterval.Quarter, -1, CDate(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10) & "/1/" & Now.Year)).ToShortDateString
+                dt_Start = DateAdd(DateInterval.Quarter, -1, New Date(Now.Year, CInt(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10)), 1)).ToShortDateString
                 dt_End = CStr(DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Quarter, 1, dt_Start))) & " 11:59:59 PM"
             Case "rdThisYear"
                 dt_All = False
-                dt_Start = CDate("1/1/" & Now.Year).ToShortDateString
-                dt_End = CStr(CDate("12/31/" & Now.Year)) & " 11:59:59 PM"
+                dt_Start = New Date(Now.Year, 1, 1).ToShortDateString
+                dt_End = CStr(New Date(Now.Year, 12, 31)) & " 11:59:59 PM"
             Case "rdLastYear"
                 dt_All = False
-                dt_Start = CDate("1/1/" & (Now.Year - 1)).ToShortDateString
-                dt_End = CStr(CDate("12/31/" & (Now.Year - 1))) & " 11:59:59 PM"
+                dt_Start = New Date(Now.Year - 1, 1, 1).ToShortDateString
+                dt_End = CStr(New Date(Now.Year - 1, 12, 31)) & " 11:59:59 PM"
             Case "rdSince"
                 dt_All = False
                 dt_Start = dpSince.Value.ToShortDateString
