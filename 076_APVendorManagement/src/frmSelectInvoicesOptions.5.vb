@@ -274,8 +274,7 @@ Partial Public Class frmSelectInvoicesOptions
 
                     If li IsNot FirstItem Then sb.Append("<td>&nbsp;</td>")
                 ElseIf rGroupPaymentsByInvoice.Checked _
-                     And (li.Tag = "ClientName" _
-                    Or li.Tag = "InvoiceNumber" _
+                     And (li.Tag = "InvoiceNumber" _
                     Or li.Tag = "InvoiceAmount" _
                     Or li.Tag = "PONumber" _
                     Or li.Tag = "InvoicePaymentGLAccount" _
