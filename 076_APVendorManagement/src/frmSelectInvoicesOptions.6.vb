@@ -78,7 +78,7 @@ Partial Public Class frmSelectInvoicesOptions
                 sb.Append("<td nowrap=""nowrap"" align=""")
                 sb.Append(Align)
                 sb.Append(""">")
-                sb.Append(DataString)
+                sb.Append(System.Net.WebUtility.HtmlEncode(DataString))
                 sb.Append("</td>")
             Next
         ElseIf rGroupInvoicesByPayment.Checked Then
@@ -102,7 +102,7 @@ Partial Public Class frmSelectInvoicesOptions
                     sb.Append("<td nowrap=""nowrap"" align=""")
                     sb.Append(Align)
                     sb.Append(""">")
-                    sb.Append(DataString)
+                    sb.Append(System.Net.WebUtility.HtmlEncode(DataString))
                     sb.Append("</td>")
                     VisCol += 1
                 End If
@@ -126,7 +126,7 @@ Partial Public Class frmSelectInvoicesOptions
                     sb.Append("<td nowrap=""nowrap"" align=""")
                     sb.Append(Align)
                     sb.Append(""">")
-                    sb.Append(DataString)
+                    sb.Append(System.Net.WebUtility.HtmlEncode(DataString))
                     sb.Append("</td>")
                     VisCol += 1
                 End If
@@ -229,7 +229,7 @@ Partial Public Class frmSelectInvoicesOptions
     Private Function NewClientRow(ByVal ClientName As String) As String
         ' The cell spans the columns counted by the last NewRowHeader call. If no column was
         ' counted, colspan is "0".
-        Return "<tr><td style=""font-size:12px; color:blue;"" colspan=""" & VisibleColumns & """><br /><b>" & ClientName & "</b></td></tr>"
+        Return "<tr><td style=""font-size:12px; color:blue;"" colspan=""" & VisibleColumns & """><br /><b>" & System.Net.WebUtility.HtmlEncode(ClientName) & "</b></td></tr>"
     End Function
 
     Private Function GetDateString() As String
