@@ -341,8 +341,10 @@ Partial Public Class frmSelectInvoicesOptions
         bIsLoading = False
         bCheckChange = False
 
-        ' ClientList must already exist at this point. Unlike the Check All path, it is not
-        ' created here.
+        ' ClientList is created here if it does not exist yet, as in the Check All path.
+        If mSettings.ClientList Is Nothing Then
+            mSettings.ClientList = New List(Of Integer)
+        End If
         mSettings.ClientList.Clear()
 
         mSettings.SaveFormSettings(mSettings)
