@@ -100,9 +100,9 @@ Public Class frmSelectVendors
                 End If
             Next
         Else
-            ' With nothing checked, the filter becomes "(1 = 1)" once closed below, so all vendors
+            ' With nothing checked, the filter becomes " AND (1 = 1)" once closed below, so all vendors
             ' are exported.
-            sWhereClause = "(1 = 1"
+            sWhereClause = " AND (1 = 1"
         End If
 
         If sWhereClause <> "" Then
@@ -122,7 +122,7 @@ Public Class frmSelectVendors
                     ' Setting a primary key throws if that column holds duplicate values.
                     ds1.Tables("Vendor").PrimaryKey = New DataColumn() {ds1.Tables("Vendor").Columns("VendorID")}
                     ds1.Tables("VendorContact").PrimaryKey = New DataColumn() {ds1.Tables("VendorContact").Columns("VContactID")}
-                    ds1.Tables("VendorActivities").PrimaryKey = New DataColumn() {ds1.Tables("VendorActivities").Columns("VendorTypeID")}
+                    ds1.Tables("VendorActivities").PrimaryKey = New DataColumn() {ds1.Tables("VendorActivities").Columns("VendorID"), ds1.Tables("VendorActivities").Columns("VendorTypeID")}
                     Dim dr1 As DataRelation
                     Dim d2 As DataColumn, d3 As DataColumn
                     d2 = ds1.Tables("Vendor").Columns("VendorID")
@@ -150,6 +150,9 @@ Public Class frmSelectVendors
                     MsgBox("An error occurred while downloading vendor information." & IIf(sErr <> "", "  The error message was:  " & sErr, ""), MsgBoxStyle.Exclamation, "Vendor Download Error")
                     Exit Sub
                 End If
+            Else
+                MsgBox("An error occurred while downloading vendor information." & IIf(sErr <> "", "  The error message was:  " & sErr, ""), MsgBoxStyle.Exclamation, "Vendor Download Error")
+                Exit Sub
             End If
             If ds1 IsNot Nothing Then
                 sXML = Functions.DatasetXML(ds1).InnerXml
