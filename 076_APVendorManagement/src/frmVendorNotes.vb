@@ -189,7 +189,7 @@ Public Class frmVendorNotes
                 curNote.UseAlertDate = True
                 curNote.AlertDate = mNotifyDate
             End If
-            If .State <> ObjectStates.Unchanged Then .State = ObjectStates.Modified
+            If .State = ObjectStates.Unchanged Then .State = ObjectStates.Modified
         End With
         Me.DialogResult = DialogResult.OK
     End Sub
@@ -238,6 +238,12 @@ Public Class frmVendorNotes
 
                 sSQL = "EXEC SaveNoteCategory " & xNullFunctions.iNull(curNote.Type, 1, True) & ", " & xNullFunctions.sNull(newText, 1, True)
                 Globals.DT.SelectScalarInteger(sSQL, o.Value, e2)
+                If e2 <> "" Then
+                    MsgBox(e2, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "Error")
+                    Me.cboCategories.SelectedIndex = -1
+                    bCTRLPressed = False
+                    Exit Sub
+                End If
 
                 For n As Integer = 0 To Me.cboCategories.Items.Count - 2
                     If CType(Me.cboCategories.Items(n), ListItem).Text > newText Then
@@ -272,7 +278,11 @@ Public Class frmVendorNotes
             "Confirm Delete") = MsgBoxResult.Yes Then
                 sSQL = "EXEC DeleteObject " & xNullFunctions.iNull(ObjectTypes.NoteCategory, 1, True) & ", " & xNullFunctions.iNull(o.Value, 1, True) & ", " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
                 Globals.DT.ExecuteSQL(sSQL, sEr, Nothing)
-                cboCategories.Items.Remove(o)
+                If sEr = "" Then
+                    cboCategories.Items.Remove(o)
+                Else
+                    MsgBox(sEr, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "Error")
+                End If
             End If
         End If
         bCTRLPressed = False
