@@ -317,7 +317,9 @@ Partial Public Class ucVendorInfo
             fStatus.Dispose()
         End If
 
-        If e.Result IsNot Nothing Then
+        If e.Error IsNot Nothing Then
+            XtraMessageBox.Show("Error getting check image.", "Error Downloading Check Image", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        ElseIf e.Result IsNot Nothing Then
             ' DoWork only ever stores a List(Of CheckImage) in e.Result, so this cast holds.
             Dim listOfCheckImages As List(Of Integrations.Banking.CheckImage) = CType(e.Result, List(Of Integrations.Banking.CheckImage))
             Dim checkForm As ControlsLib.frmCheck = New ControlsLib.frmCheck(listOfCheckImages.ToArray())
@@ -345,12 +347,16 @@ Partial Public Class ucVendorInfo
         Dim sError As String = ""
 
         Try
-            ' Any error is swallowed, and the caller then receives an empty account number.
+            ' Any error is raised to the caller instead of returning an empty account number.
             sSQL = "EXEC GetBankAccountNumber " & xNullFunctions.iNull(AccountID, 1, True)
             DT.SelectScalarString(sSQL, sBankAcctNum, sError)
         Catch ex As Exception
-
+            sError = ex.Message
         End Try
+
+        If sError <> "" Then
+            Throw New Exception(sError)
+        End If
 
         Return sBankAcctNum
     End Function
