@@ -221,10 +221,11 @@ Partial Public Class ucVendorInfo
             Dim iCount As Long = 0
             Dim errMsg As String = ""
             Dim query As String = "EXEC [GetVendorOpenInvoiceCount] " & xNullFunctions.iNull(iVendorID, 1, True)
-            ' If the count query fails, loading stops here with curVendor already replaced.
-            ' bIsLoading then stays True and State is not reset.
+            ' If the count query fails, the form is loaded with no vendor instead, which also
+            ' resets bIsLoading and State.
             If Not DT.SelectScalarInteger(query, iCount, errMsg) Then
                 MsgBox(errMsg, MsgBoxStyle.Exclamation, gBrandName)
+                Me.LoadThisVendor(Nothing)
                 Exit Sub
             Else
                 ' Any open invoice, even one, blocks saving the vendor's information.
@@ -458,7 +459,7 @@ Partial Public Class ucVendorInfo
             Me.lblVendorID.Visible = False
         End If
 
-        ' The load flag and view state are only reset when loading reaches the end.
+        ' The load flag and view state are reset when loading reaches the end.
         Me.bIsLoading = False
         Me.State = AlmeVo.Enums.FormStates.VIEW_STATE
 
