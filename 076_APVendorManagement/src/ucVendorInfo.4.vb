@@ -107,13 +107,18 @@ Partial Public Class ucVendorInfo
         Me.mHomeNode = AppendNode("Home" & IIf(objCompanyHome.ToString <> "", " - " & objCompanyHome.ToString, ""), Nothing, objCompanyHome, 0)
 
         strSql = "EXEC LoadClients " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True) & ", 0"
-        DT.SelectFill(strSql, "Clients", ds, strMsg)
+        If Not DT.SelectFill(strSql, "Clients", ds, strMsg) Then
+            MsgBox(strMsg, MsgBoxStyle.Exclamation, "Load Error")
+            Me.tvAssignments.EndUnboundLoad()
+            Exit Sub
+        End If
 
         strSql = "EXEC LoadDivisions " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True) & ", 0"
-        ' Only the division load is checked. On failure the message is shown and the tree keeps
+        ' Both loads are checked. On failure the message is shown and the tree keeps
         ' just the Home node added above.
         If Not DT.SelectFill(strSql, "Divisions", ds, strMsg) Then
             MsgBox(strMsg, MsgBoxStyle.Exclamation, "Load Error")
+            Me.tvAssignments.EndUnboundLoad()
             Exit Sub
         End If
 
@@ -360,7 +365,10 @@ Partial Public Class ucVendorInfo
                 xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True) & ", " & _
                 xNullFunctions.iNull(Common_Objects.Globals.gMgmtCoAllowCorporateAccounting, 1, True)
 
-            DT.SelectFill(strSql, "IN", ds, strMsg)
+            If Not DT.SelectFill(strSql, "IN", ds, strMsg) Then
+                MsgBox(strMsg, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
+                Exit Sub
+            End If
 
             Dim params() As OleDb.OleDbParameter = (New ArrayList From
                                                         {
