@@ -109,9 +109,13 @@ Partial Public Class ucVendorInfo
 
 			''FIRST, LOAD VENDOR ACCOUNT TYPE
 			strSQL = "EXEC LoadVendorAccountingTypes"
-			' Both result sets fill the same DataSet under different table names. strError is not
-			' checked, so a failed fill shows up as a missing table in the loop below.
+			' Both result sets fill the same DataSet under different table names. strError is
+			' checked after this fill, and a failure is reported before the loop below.
 			DT.SelectFill(strSQL, "VAT", ds, strError)
+			If strError <> "" Then
+				MsgBox(strError, MsgBoxStyle.Exclamation, gBrandName)
+				Return
+			End If
 
 			For Each dr As DataRow In ds.Tables("VAT").Rows
 				li = New Common_Objects.ListItem
@@ -366,10 +370,9 @@ Partial Public Class ucVendorInfo
 				''check that clipboard contents is valid
 				If Not assgnClipBoard Is Nothing Then
 					If assgnClipBoard.Count > 0 Then
-						' Paste goes ahead only when the first item is a VendorAssignment and this
-						' vendor already has at least one assignment. Otherwise the failure
-						' message below is shown.
-						If TypeOf (assgnClipBoard(0)) Is APClasses.VendorAssignment AndAlso curVendor.Assignments.Count > 0 Then
+						' Paste goes ahead only when the first item is a VendorAssignment.
+						' Otherwise the failure message below is shown.
+						If TypeOf (assgnClipBoard(0)) Is APClasses.VendorAssignment Then
 
 							If MsgBox("This PASTE operation will overwrite any existing assignments for the selected vendor." & vbCrLf & vbCrLf & "Are you sure you want to do this?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Data Overwrite Warning") = MsgBoxResult.No Then Return
 
