@@ -278,6 +278,7 @@ Partial Public Class ucVendorInfo
                     If iCorpPayeeID <> 0 AndAlso iCorpPayeeID <> curVendor.VendorID Then
                         MsgBox("There is a corporate accounting payee already.", 48, "Unable to proceed")
                         chkCorporateAccPayee.Checked = False
+                        Me.Cursor = Cursors.Default
                         Exit Sub
                     End If
                 End If
@@ -294,7 +295,7 @@ Partial Public Class ucVendorInfo
                     If Not bPreventInfoUpdate Then
                         .CompanyName = txtVendorName.Text
                         .DBA = txtVendorDBA.Text
-                        .VendorCode = txtVendorCode.Text
+                        .VendorCode = txtVendorCode.Text.Trim
                         .Location = txtLocation.Text
                         .Phone = txtPhone.Text
                         .Fax = txtFax.Text
@@ -379,8 +380,9 @@ Partial Public Class ucVendorInfo
                     'need to reload the ratings
                     .RatingsLoaded = False
 
+                    Dim bIsNew As Boolean = (State = Enums.FormStates.InAddMode)
                     State = Enums.FormStates.NotInEditMode
-                    RaiseEvent Saved(curVendor, State = Enums.FormStates.InAddMode, bNameChange, bNeedsReload)
+                    RaiseEvent Saved(curVendor, bIsNew, bNameChange, bNeedsReload)
                     ' Reset after the Saved event has carried it, so a later save reports a reload
                     ' only if something sets it again.
                     bNeedsReload = False
@@ -522,7 +524,8 @@ nexgone:
             Dim Params As New ArrayList
             Params.Add(BuildParam(OleDb.OleDbType.LongVarChar, sNewType, "@ActivityType"))
             Params.Add(BuildParam(OleDb.OleDbType.Integer, xNullFunctions.iNull(gUsr.RefID), "@UserID"))
-            DT.ExecuteSPScalarInteger("[SaveVendorActivityType]", Params.ToArray(GetType(OleDb.OleDbParameter)), xID, sEMsg)
+            If Not DT.ExecuteSPScalarInteger("[SaveVendorActivityType]", Params.ToArray(GetType(OleDb.OleDbParameter)), xID, sEMsg) Then _
+                MsgBox(sEMsg, MsgBoxStyle.Information, gBrandName) : Exit Sub
             If xID > 0 Then 'note with a stored value id of 0 means the row already exist and the insert failed
                 Dim xLI As New Common_Objects.ListItem(sNewType, xID)
                 'place the new type in the list, in order
