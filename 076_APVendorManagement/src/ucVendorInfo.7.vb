@@ -100,6 +100,7 @@ Partial Public Class ucVendorInfo
                 bSQLDidWork = DT.SelectScalarInteger(sSQL, RowCount, errMessage)
 
                 If bSQLDidWork Then
+                    ActivityTypeID = CInt(CType(clstActivityTypes.SelectedItem, ListItem).Value)
                     clstActivityTypes.Items.Remove(clstActivityTypes.SelectedItem)
                     Dim li As New ListItem(sVendorActvityTypeName, ActivityTypeID)
                     Dim bAdded As Boolean = False
@@ -149,7 +150,11 @@ Partial Public Class ucVendorInfo
             ' RefID.
             sSQL = "EXEC DeleteObject " & AlmeVo.Enums.ObjectTypes.VendorActivityType & ", " & iNull(iNull(CType(clstActivityTypes.SelectedItem, ListItem).Value, 1), 1) & ", " & iNull(gUsr.RefID, 1)
             DT.ExecuteSQL(sSQL, errMessage, Nothing)
-            clstActivityTypes.Items.Remove(clstActivityTypes.SelectedItem)
+            If errMessage = "" Then
+                clstActivityTypes.Items.Remove(clstActivityTypes.SelectedItem)
+            Else
+                MsgBox(errMessage, MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, "Delete Vendor Activity Type")
+            End If
         End If
 
 
@@ -238,7 +243,9 @@ Partial Public Class ucVendorInfo
                             contact.Name = contact.Name.Substring(1)
                         End If
 
-                        contact.ObjectState = ObjectStates.Dirty
+                        If Not contact.ObjectState = ObjectStates.Deleted Then
+                            contact.ObjectState = ObjectStates.Dirty
+                        End If
                     End If
                 Next
                 curVendor.Contacts.Insert(0, newContact)
@@ -283,7 +290,7 @@ Partial Public Class ucVendorInfo
             contactForm.chkIsPrimary.Checked = contact.IsPrimary
 
             If contactForm.ShowDialog() = DialogResult.OK Then
-                Dim bDirty As Boolean = (contact.Name <> contactForm.txtName.Text Or contact.Name <> contactForm.txtName.Text Or contact.Title <> contactForm.txtTitle.Text Or contact.Phone <> contactForm.txtPhone.Text Or contact.Mobile <> contactForm.txtMobile.Text Or contact.Fax <> contactForm.txtFax.Text Or contact.Email <> contactForm.txtEmail.Text Or contact.Username <> contactForm.txtUserID.Text Or contact.Password <> contactForm.txtPassword.Text Or contact.IsPrimary <> contactForm.chkIsPrimary.Checked)
+                Dim bDirty As Boolean = (If(contact.Name.StartsWith("*"), contact.Name.Substring(1), contact.Name) <> contactForm.txtName.Text Or contact.Title <> contactForm.txtTitle.Text Or contact.Phone <> contactForm.txtPhone.Text Or contact.Mobile <> contactForm.txtMobile.Text Or contact.Fax <> contactForm.txtFax.Text Or contact.Email <> contactForm.txtEmail.Text Or contact.Username <> contactForm.txtUserID.Text Or contact.Password <> contactForm.txtPassword.Text Or contact.IsPrimary <> contactForm.chkIsPrimary.Checked)
                 Dim bPrimaryChanged As Boolean = (contact.IsPrimary <> contactForm.chkIsPrimary.Checked)
                 If bDirty Then
                     contact.Name = contactForm.txtName.Text
