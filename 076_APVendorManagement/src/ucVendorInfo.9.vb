@@ -92,6 +92,7 @@ Partial Public Class ucVendorInfo
             Else : Exit Sub
             End If
         End If
+        If curVendor Is Nothing OrElse curVendor.VendorID = 0 Then Exit Sub
         Dim iFrm As New frmInsuranceInfo(Enums.ObjectTypes.Vendor)
 
         Dim errstr As String = ""
@@ -305,7 +306,9 @@ Partial Public Class ucVendorInfo
              New Point(CInt(34 * fact) + X, CInt(32 * fact) + Y)
         }
 
-        e.Graphics.FillPolygon(New SolidBrush(clr), starPoints)
+        Using starBrush As New SolidBrush(clr)
+            e.Graphics.FillPolygon(starBrush, starPoints)
+        End Using
         e.Graphics.DrawPolygon(Pens.Black, starPoints)
     End Sub
 
@@ -345,8 +348,12 @@ Partial Public Class ucVendorInfo
              New Point(CInt(80 * fact) + X, CInt(100 * fact) + Y),
              New Point(CInt(50 * fact) + X, CInt(84 * fact) + Y)
            }
-        e.Graphics.FillPolygon(New SolidBrush(Color.White), starPointsWhite)
-        e.Graphics.FillPolygon(New SolidBrush(clr), starPointsColor)
+        Using whiteBrush As New SolidBrush(Color.White)
+            e.Graphics.FillPolygon(whiteBrush, starPointsWhite)
+        End Using
+        Using colorBrush As New SolidBrush(clr)
+            e.Graphics.FillPolygon(colorBrush, starPointsColor)
+        End Using
         e.Graphics.DrawPolygon(Pens.Black, starPointsBorder)
     End Sub
 
@@ -468,6 +475,7 @@ Partial Public Class ucVendorInfo
                         Dim aryCell1 As String() = e.CellValue1.ToString.Split(" "c)
                         Dim aryCell2 As String() = e.CellValue2.ToString.Split(" "c)
                         e.SortResult = Date.Compare(CDate(aryCell1(0)), CDate(aryCell2(0)))
+                        e.Handled = True
                         Exit Select
                     Catch ex As Exception
                         'do nothing
