@@ -19,8 +19,9 @@ Partial Class ucVendorNotes
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ucVendorNotes))
-        Me.BarManager1 = New DevExpress.XtraBars.BarManager()
+        Me.BarManager1 = New DevExpress.XtraBars.BarManager(Me.components)
         Me.Bar1 = New DevExpress.XtraBars.Bar()
         Me.tsbView = New DevExpress.XtraBars.BarButtonItem()
         Me.tsbNew = New DevExpress.XtraBars.BarButtonItem()
@@ -32,7 +33,7 @@ Partial Class ucVendorNotes
         Me.barDockControlRight = New DevExpress.XtraBars.BarDockControl()
         Me.gcNotes = New DevExpress.XtraGrid.GridControl()
         Me.gvNotes = New DevExpress.XtraGrid.Views.Grid.GridView()
-        Me.cmnuNotes = New System.Windows.Forms.ContextMenuStrip()
+        Me.cmnuNotes = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.AddNewNoteToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.EditNoteToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.DeleteNoteToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
