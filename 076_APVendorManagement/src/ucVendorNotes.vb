@@ -73,6 +73,7 @@ Public Class ucVendorNotes
         Dim frmNotes As New frmVendorNotes(vNote, False)
         frmNotes.LoadForm(0)
         frmNotes.ShowDialog()
+        frmNotes.Dispose()
 
     End Sub
 
@@ -97,6 +98,7 @@ Public Class ucVendorNotes
             gvNotes.RefreshData()
             RaiseEvent SomethingChanged()
         End If
+        frmNotes.Dispose()
     End Sub
 
     Private Sub tsbEdit_ItemClick(ByVal sender As Object, ByVal e As ItemClickEventArgs) Handles tsbEdit.ItemClick, EditNoteToolStripMenuItem.Click
@@ -113,6 +115,7 @@ Public Class ucVendorNotes
             gvNotes.RefreshData()
             RaiseEvent SomethingChanged()
         End If
+        frmNotes.Dispose()
     End Sub
 
     Private Sub tsbDelete_ItemClick(ByVal sender As Object, ByVal e As ItemClickEventArgs) Handles tsbDelete.ItemClick, DeleteNoteToolStripMenuItem.Click
@@ -177,6 +180,8 @@ Public Class ucVendorNotes
         For i As Integer = 0 To gvNotes.RowCount - 1
             Dim row As Note = gvNotes.GetRow(i)
             If row.NoteID = iNoteID Then
+                gvNotes.ClearSelection()
+                gvNotes.FocusedRowHandle = i
                 gvNotes.SelectRow(i)
                 tsbEdit.PerformClick()
                 Exit Sub
