@@ -237,11 +237,11 @@ Public Class ACHDefinition
                 ' The parent ID is set after the definition is saved, so plans under a newly added
                 ' definition link to its new ID.
                 mPP.ACHDefinitionID = mID
-                ' Plan save and delete results are not checked here. True means only that the
-                ' definition step succeeded, and eMsg holds whatever the last plan call left.
-                mPP.Save(eMsg)
+                ' A failed plan save or delete stops here and returns False, with eMsg holding
+                ' that plan call's message.
+                If Not mPP.Save(eMsg) Then Return False
             ElseIf mPP.State = ObjectStates.Deleted Then
-                mPP.Delete(eMsg)
+                If Not mPP.Delete(eMsg) Then Return False
             End If
         Next
 
