@@ -301,18 +301,18 @@ End Property
         ' Links are replaced, not merged: every existing link is removed and the current list is
         ' written back. An empty list leaves the plan with no posting code links.
         sSQL = "EXEC DeletePCToPPLinks " & xNullFunctions.iNull(mID, 1, True)
-        Globals.DT.ExecuteSQL(sSQL, eMsg)
+        If Not Globals.DT.ExecuteSQL(sSQL, eMsg) Then Return False
         For i As Integer = 0 To mPostingCodeIDs1.Count - 1
             sSQL = "EXEC SavePCToPPLink " & xNullFunctions.iNull(mID, 1, True) & ", " & xNullFunctions.iNull(mPostingCodeIDs1(i), 1, True)
-            Globals.DT.ExecuteSQL(sSQL, eMsg)
+            If Not Globals.DT.ExecuteSQL(sSQL, eMsg) Then Return False
         Next
 
         ' Same rule for ledger accounts: an empty TAcctIDS removes every ledger account link.
         sSQL = "EXEC DeleteTAcctToPPLinks " & xNullFunctions.iNull(mID, 1, True)
-        Globals.DT.ExecuteSQL(sSQL, eMsg)
+        If Not Globals.DT.ExecuteSQL(sSQL, eMsg) Then Return False
         For i As Integer = 0 To mTAcctIDS.Count - 1
             sSQL = "EXEC SaveTAcctToPPLink " & xNullFunctions.iNull(mID, 1, True) & ", " & xNullFunctions.iNull(mTAcctIDS(i), 1, True)
-            Globals.DT.ExecuteSQL(sSQL, eMsg)
+            If Not Globals.DT.ExecuteSQL(sSQL, eMsg) Then Return False
         Next
         Return True
     End Function
@@ -321,7 +321,7 @@ End Property
         Dim sSQL As String = ""
         ' Passes the current user's ID along with the plan ID.
         sSQL = "EXEC DeleteACHPaymentPlan " & xNullFunctions.iNull(mID, 1, True) & ", " & xNullFunctions.iNull(gUsr.RefID, 1, True)
-        Globals.DT.ExecuteSQL(sSQL, eMsg)
+        Return Globals.DT.ExecuteSQL(sSQL, eMsg)
     End Function
 
 
