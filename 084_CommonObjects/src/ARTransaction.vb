@@ -903,8 +903,7 @@ Imports LoggingService
             Dim s As String = ""
             s = "EXEC ReverseARTransaction " & iNull(mID, 1) & ", " & iNull(mPostingCode.Type, 1) & ", " & dNull(PostingDate, 1) & ", " & bNull(mShowReversal, 1) & ", " & bNull(bIsNSFReversal, 1) & ", " & iNull(gUsr.RefID, 1)
 
-            localDT.ExecuteSQL(s, eMsg)
-            mReversed = True
+            If localDT.ExecuteSQL(s, eMsg) Then mReversed = True
 
         End Using
     End Sub
@@ -930,7 +929,9 @@ Imports LoggingService
             ' A transaction with a ReversalID posts with the posting code's accounts swapped. For
             ' example, a code that debits receivables and credits income gives a reversal that
             ' debits income and credits receivables.
-            If mReversalID > 0 Then
+            If mPostingCode Is Nothing Then
+                ' Without a posting code the account IDs keep their current values.
+            ElseIf mReversalID > 0 Then
                 mDebitAccountID = mPostingCode.CreditGLAcctID
                 mCreditAccountID = mPostingCode.DebitGLAcctID
             Else
@@ -981,7 +982,7 @@ Imports LoggingService
                             If ap.PostingDate < #1/1/2000# Then ap.PostingDate = pD
 
                             With New AppliedPaymentProcess(ap, mClientID, dAcctID, cAcctID, mCostCenterID, chargeCenterID, pD, GeneralLedgerEntry.GLSources.AR, localDT)
-                                .Post(DT, erMsg)
+                                .Post(localDT, erMsg)
                             End With
                         Next
                     Else
@@ -1066,8 +1067,8 @@ Imports LoggingService
                         iNull(mBatchID, 1) & ", " &
                         iNull(mARBasis, 1) & "," &
                         iNull(0, 1) & "," &
-                        iNull(0, 1) & "," &
-                        iNull(mCCID, 1) & ", " &
+                        iNull(mReversalID, 1) & "," &
+                        iNull(mCostCenterID, 1) & ", " &
                         iNull(mDebitAccountID, 1) & ", " &
                         iNull(mCreditAccountID, 1) & ", " &
                         iNull(UserID, 0, True) &
@@ -1198,7 +1199,7 @@ Imports LoggingService
                 aTrans.PostingCode(localDT).CostCenterID = mCostCenterID
                 If mIsRentalParent Then
                     'we need to get the original debit and credit accounts from the original parent transaction for the posting code
-                    Dim pC As PostingCode = mPostingCode.Copy
+                    Dim pC As PostingCode = CType(Me.PostingCode(localDT), PostingCode).Copy
                     s = "EXEC [ART_GetOriginalAccounts] " & iNull(ID, 1)
                     Dim ds As New DataSet
                     If Not localDT.SelectFill(s, "A", ds, eMsg) Then Return False
@@ -1225,6 +1226,10 @@ Imports LoggingService
                         Return False
                     End If
                 End If
+                If Not mReversed Then
+                    eMsg = "The transaction could not be marked as reversed."
+                    Return False
+                End If
                 If revInterest Then
                     For Each dr As DataRow In names.Tables("AITransactions").Rows
                         dr("InterestApplied") = False
@@ -1245,7 +1250,7 @@ Imports LoggingService
                         intAmt = decNull(dr("Amount")) - decNull(dr("AppliedInterestAmount"))
                         If intAmt > 0 Then netNewIntTrans = True
                         'reverse all applied interest charges first -- then post new ones in that same loop.
-                        If aT.ReverseEntry(localDT, ipD, False, ReversalReason, eMsg) = False Then Return True
+                        If aT.ReverseEntry(localDT, ipD, False, ReversalReason, eMsg) = False Then Return False
 
 
                         'Interest Transactions are now no longer posted at time of posting themes or charges
@@ -1307,6 +1312,7 @@ Imports LoggingService
                     Dim params() As OleDb.OleDbParameter = {BuildParam(OleDb.OleDbType.Integer, ID, "@ARTransaction", ParameterDirection.Input)}
                     If Not localDT.ExecuteSPFill("[LoadRentalParentTransactions]", params, "parART", ds, eMsg) Then
                         MsgBox(eMsg, MsgBoxStyle.Information, gBrandName)
+                        Return True
                     End If
                     For Each dr As DataRow In ds.Tables("parART").Rows
                         Dim parentTrans As New ARTransaction(dr, iNull(dr("CostCenterID")))
@@ -1336,8 +1342,8 @@ Imports LoggingService
             s = "EXEC [CheckForReversedTransaction] " & iNull(ID, 1)
             Try
                 bEligable = False
-                ' Any exception from this check is swallowed, and the method then builds the
-                ' reversal as if the transaction were not reversed.
+                ' An exception from this check ends the method with False and its message in
+                ' eMsg.
                 DT.SelectScalarObject(s, bEligable, "b", eMsg)
                 If bEligable Then
                     eMsg = "Transaction is already reversed."
@@ -1346,7 +1352,8 @@ Imports LoggingService
                     Return True
                 End If
             Catch ex As Exception
-
+                eMsg = ex.Message
+                Return False
             End Try
 
 
@@ -1381,7 +1388,7 @@ Imports LoggingService
             aTrans.CostCenterID = mCostCenterID
             If mIsRentalParent Then
                 'we need to get the original debit and credit accounts from the original parent transaction for the posting code
-                Dim pC As PostingCode = mPostingCode.Copy
+                Dim pC As PostingCode = Me.PostingCode.Copy
                 s = "EXEC [ART_GetOriginalAccounts] " & iNull(ID, 1)
                 Dim ds As New DataSet
                 If Not DT.SelectFill(s, "A", ds, eMsg) Then Return False
@@ -1418,7 +1425,7 @@ Imports LoggingService
                     intAmt = decNull(dr("Amount")) - decNull(dr("AppliedInterestAmount"))
                     If intAmt > 0 Then netNewIntTrans = True
                     'reverse all applied interest charges first -- then post new ones in that same loop.
-                    If aT.ReverseEntry(DT, postDate, False, ReversalReason, eMsg) = False Then Return True
+                    If aT.ReverseEntry(DT, postDate, False, ReversalReason, eMsg) = False Then Return False
 
 
                     'Interest Transactions are now no longer posted at time of posting themes or charges
