@@ -102,6 +102,9 @@ Public Class ARTransactionDetail
         Dim SQL As String = "EXEC GetPostingCodeFromID " & xNullFunctions.iNull(PostingCodeID, 1)
 
         DT.SelectFill(SQL, "PC", ds, eMsg)
+        If Not String.IsNullOrEmpty(eMsg) Then
+            Throw New Exception(eMsg)
+        End If
         Dim row As DataRow
         For Each row In ds.Tables("PC").Rows
             Return New PostingCode(row)
