@@ -30,6 +30,7 @@ Public Class Account
     Private mHasSubAccounts As Boolean = False
     Private mIsBankLink As Boolean = False
     Private mBank As Bank = Nothing
+    Private mRowBankID As Integer = 0
     Private mBankAccountNumber As String = ""
     Private mCheckNumberSeries As Integer = 1
     Private mStartingCheckNumber As Integer = 1
@@ -300,6 +301,7 @@ Public Class Account
         End Get
         Set(Value As Bank)
             mBank = Value
+            mRowBankID = 0
         End Set
 
     End Property
@@ -439,6 +441,7 @@ Public Class Account
         ' defaults (series 1, starting number 1, ShowFractional and UseName true), and Save still
         ' sends those values.
         If mIsBankLink And iNull(dr("BankID")) > 0 Then
+            mRowBankID = iNull(dr("BankID"))
             mBankAccountNumber = sNull(dr("BankAccountNumber"))
             mCheckNumberSeries = iNull(dr("CheckNumberSeries"))
             mStartingCheckNumber = iNull(dr("StartingCheckNumber"))
@@ -522,8 +525,8 @@ Public Class Account
                 al.Add(BuildParam(System.Data.OleDb.OleDbType.LongVarChar, mDescription, "@Description", ParameterDirection.Input, 0))
 
                 ' The row constructor never sets mBank. Unless Bank is assigned or LoadBank is
-                ' called before Save, @BankID goes out as 0 even when the stored row had a bank.
-                Dim iBank As Integer = 0
+                ' called before Save, @BankID goes out as the bank id read from the row.
+                Dim iBank As Integer = mRowBankID
 
                 If mBank IsNot Nothing Then
                     iBank = iNull(mBank.BankID)
