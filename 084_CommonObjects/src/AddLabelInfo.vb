@@ -200,7 +200,7 @@ Public Class AddLabelInfo
     ''' "12 Main St" with unit "4B" gives "12 Main St, 4B". Only the name is trimmed.
     ''' </summary>
     Public Function GetTextString()
-        Return mDisplayName.Trim & "|" & mAddress1 & IIf(mUnitNumber = "", "", ", " & mUnitNumber) & "|" & _
+        Return (mDisplayName & "").Trim & "|" & mAddress1 & IIf(mUnitNumber = "", "", ", " & mUnitNumber) & "|" & _
           mAddress2 & "|" & mCity & "|" & mState & "|" & mZip
     End Function
     Public Function GetTextLine(ByVal lblSet As LabelSetting) As String
@@ -280,7 +280,7 @@ Public Class AddLabelInfo
                 If strLines(intX).EndsWith(strReplaceItem(intY)) And strReplaceWith(intY) = "" Then
                     strLines(intX) = strLines(intX).Replace(strReplaceItem(intY), "")
                     If strLines(intX).Contains("]") Then
-                        strLines(intX) = strLines(intX).Substring(0, strLines(intX).LastIndexOf("]"))
+                        strLines(intX) = strLines(intX).Substring(0, strLines(intX).LastIndexOf("]") + 1)
                     Else
                         ' When no other placeholder is left on the line, its literal text is
                         ' dropped as well, so the line disappears.
