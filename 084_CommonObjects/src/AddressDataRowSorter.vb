@@ -73,19 +73,23 @@ Public Class AddressDataRowSorter
 
 						Case LastSortTypes.UnitNumber
 							Dim bIsNumeric As Boolean = True
+							Dim bXIsNumeric As Boolean = True
+							Dim bYIsNumeric As Boolean = True
 							Dim xNum As Integer
 							Dim yNum As Integer
-							' If the value on either row fails to parse, both rows fall back to a
-							' string compare, as with "12" against "12A".
+							' A blank value sorts first, then values that parse, then the rest, as with
+							' "12" against "12A". When neither parses, the rows fall back to a string compare.
 							Try
 								xNum = Integer.Parse(CType(x, DataRow).Item("UnitNumber"))
 							Catch ex As Exception
 								bIsNumeric = False
+								bXIsNumeric = False
 							End Try
 							Try
 								yNum = Integer.Parse(CType(y, DataRow).Item("UnitNumber"))
 							Catch ex As Exception
 								bIsNumeric = False
+								bYIsNumeric = False
 							End Try
 
 							If bIsNumeric Then
@@ -97,8 +101,11 @@ Public Class AddressDataRowSorter
 									iResult = 0
 								End If
 							Else
-								If CType(x, DataRow).Item("UnitNumber") <> "" Or CType(y, DataRow).Item("UnitNumber") <> "" Then
-									iResult = String.Compare(CType(x, DataRow).Item("UnitNumber"), CType(y, DataRow).Item("UnitNumber"))
+								If bXIsNumeric <> bYIsNumeric Then
+									iResult = If(bXIsNumeric, -1, 1)
+									If CType(x, DataRow).Item("UnitNumber").ToString = "" Or CType(y, DataRow).Item("UnitNumber").ToString = "" Then iResult = -iResult
+								ElseIf CType(x, DataRow).Item("UnitNumber").ToString <> "" Or CType(y, DataRow).Item("UnitNumber").ToString <> "" Then
+									iResult = String.Compare(CType(x, DataRow).Item("UnitNumber").ToString, CType(y, DataRow).Item("UnitNumber").ToString)
 								Else
 									iResult = 0
 								End If
@@ -128,8 +135,8 @@ Public Class AddressDataRowSorter
 									iResult = 0
 								End If
 							Else
-								If CType(x, DataRow).Item("LotNumber") <> "" Or CType(y, DataRow).Item("LotNumber") <> "" Then
-									iResult = String.Compare(CType(x, DataRow).Item("LotNumber"), CType(y, DataRow).Item("LotNumber"))
+								If CType(x, DataRow).Item("LotNumber").ToString <> "" Or CType(y, DataRow).Item("LotNumber").ToString <> "" Then
+									iResult = String.Compare(CType(x, DataRow).Item("LotNumber").ToString, CType(y, DataRow).Item("LotNumber").ToString)
 								Else
 									iResult = 0
 								End If
