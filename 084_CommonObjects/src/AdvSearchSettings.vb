@@ -107,11 +107,13 @@
 			fs.Close()
 			If iSettings IsNot Nothing Then
 				With iSettings
-					' Only these three values come from the stored copy. ResultsHeight,
-					' SearchBoxList and ColumnList keep their initial values.
+					' All stored values come from the stored copy.
 					Me.mShowClientSelector = .ShowClientSelector
 					Me.mShowPriorOwners = .ShowPriorOwners
 					Me.mTabs = .Tabs
+					Me.mResultsHeight = .ResultsHeight
+					Me.mSearchBoxList = .SearchBoxList
+					Me.mColumnList = .ColumnList
 				End With
 				bRes = True
 			End If
