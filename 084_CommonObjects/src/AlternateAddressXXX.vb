@@ -89,9 +89,9 @@ Public Class AlternateAddressXXX
     ReadOnly Property AddressOnOneLine As String
         Get
             ' The unit and Address2 commas appear only when those parts are non-empty. Country
-            ' is dropped for "USA" or "United States" in any case: "12 Main St, Apt 4,
-            ' Springfield, IL  62701".
-            Return Me.Address1 & IIf(Me.UnitNumber <> "", ", ", "") & Me.UnitNumber & IIf(Me.Address2 <> "", ", ", "") & Me.Address2 & ", " & Me.City & ", " & Me.State & "  " & Me.Zip & IIf(Me.Country.ToLower = "usa" Or Me.Country.ToLower = "united states", "", Me.Country)
+            ' is dropped when empty or "USA" or "United States" in any case: "12 Main St, Apt 4,
+            ' Springfield, IL  62701"; any other follows the zip as "  Canada".
+            Return Me.Address1 & IIf(Me.UnitNumber <> "", ", ", "") & Me.UnitNumber & IIf(Me.Address2 <> "", ", ", "") & Me.Address2 & ", " & Me.City & ", " & Me.State & "  " & Me.Zip & IIf(Me.Country = "" Or Me.Country.ToLower = "usa" Or Me.Country.ToLower = "united states", "", "  " & Me.Country)
         End Get
     End Property
 
@@ -193,8 +193,10 @@ Public Class AlternateAddressXXX
         Dim sqlStr As String = ""
         ' DeleteObject takes the object type, the record ID and the user ID, in that order.
         sqlStr = "EXEC DeleteObject " & iNull(ObjectTypes.ContactAlternateAddress, 1) & ", " & iNull(mAddressID, 1) & ", " & iNull(gUsr.RefID, 1)
-        DT.ExecuteSQL(sqlStr, eMsg)
-        Return True 'assume success
+        If Not DT.ExecuteSQL(sqlStr, eMsg) Then
+            Return False
+        End If
+        Return True
     End Function
 #End Region
 
