@@ -703,8 +703,10 @@ Public Class Applicant
         cmd = "EXEC DeleteObject " & xNullFunctions.iNull(Enums.ObjectTypes.Applicant, 1, True) & ", " & xNullFunctions.iNull(Me.ApplicantID, 1, True) & ", " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
         ' ExecuteSQL receives eMsg by reference, so any text it writes is what the caller sees in
         ' eMsg afterwards.
-        Globals.DT.ExecuteSQL(cmd, eMsg, Nothing)
-        ' The result of ExecuteSQL is not checked here. Whatever it wrote to eMsg is still passed
+        If Not Globals.DT.ExecuteSQL(cmd, eMsg, Nothing) Then
+            Return False
+        End If
+        ' The result of ExecuteSQL is checked above. Whatever it wrote to eMsg is still passed
         ' back through the ByRef argument.
         Return True
     End Function
