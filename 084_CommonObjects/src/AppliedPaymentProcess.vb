@@ -239,6 +239,7 @@ Public Class AppliedPaymentProcess
                 If mTokenID = 0 Then
                     sSQL = "EXEC GetTransactionConfirmationToken"
                     localDT.SelectScalarInteger(sSQL, mTokenID, eMsg)
+                    If mTokenID = 0 Then Return False
                 Else
                     sSQL = "EXEC GetTransactionConfirmationTokenFromID " & xNullFunctions.iNull(mTokenID, 1, True)
                     localDT.SelectScalarInteger(sSQL, bTokenUsed, eMsg)
@@ -301,8 +302,11 @@ Public Class AppliedPaymentProcess
                         ' A posting date before 2001 is treated as unset and takes the process
                         ' posting date instead.
                         If ap.PostingDate < #1/1/2001# Then ap.PostingDate = mPostingDate
-                        ' A failed save returns False at once, before any GL entry is posted.
+                        ' A failed save rolls back what was saved under the token and returns
+                        ' False, before any GL entry is posted.
                         If Not ap.Save(eMsg, localDT) Then
+                            sSQL = "EXEC RollbackAppliedPaymentTransactions " & xNullFunctions.iNull(mTokenID, 1, True)
+                            localDT.ExecuteSQL(sSQL, "", Nothing)
                             Return False
                         End If
 
