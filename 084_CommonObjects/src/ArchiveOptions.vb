@@ -159,8 +159,9 @@ Public Class ArchiveOptions
          xNullFunctions.bNull(mCheckStubImages, 1, True), xNullFunctions.bNull(mDocuments, 1, True), xNullFunctions.bNull(mStatements, 1, True),
          xNullFunctions.bNull(mPictures, 1, True), xNullFunctions.iNull(mMonths, 1, True), xNullFunctions.sNull(mFilePath, 1, True))
 
-        ' eMsg is local and never returned, so a failed save is not reported to the caller.
+        ' A failed save is reported to the caller as an exception carrying eMsg.
         Globals.DT.ExecuteSQL(sSQL, eMsg, Nothing)
+        If eMsg <> "" Then Throw New ApplicationException(eMsg)
     End Sub
 
 #End Region
