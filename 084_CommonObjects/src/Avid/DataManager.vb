@@ -21,10 +21,15 @@ Namespace Avid
             Dim s As String = String.Empty
 
             Dt.GetSettingValue("AvidUrl", Url, s)
+            If s <> String.Empty Then eMsg = s
             Dt.GetSettingValue("AvidSubscriptionKey", SubscriptionKey, s)
+            If s <> String.Empty Then eMsg = s
             Dt.GetSettingValue("AvidHost", Host, s)
+            If s <> String.Empty Then eMsg = s
             Dt.GetSettingValue("AvidUsername", Username, s)
+            If s <> String.Empty Then eMsg = s
             Dt.GetSettingValue("AvidPassword", Password, s)
+            If s <> String.Empty Then eMsg = s
 
         End Sub
 
@@ -115,33 +120,36 @@ Namespace Avid
 
             End If
 
-            Dim client As New HttpClient()
-            ' The internal payment id is sent as the external payment id of the payment to void.
-            Dim request As New HttpRequestMessage(HttpMethod.Delete, $"{Url}/payments?externalPaymentIds={paymentId}")
+            Using client As New HttpClient()
+                ' The internal payment id is sent as the external payment id of the payment to void.
+                Using request As New HttpRequestMessage(HttpMethod.Delete, $"{Url}/payments?externalPaymentIds={paymentId}")
 
-            request.Headers.Add("Ocp-Apim-Subscription-Key", SubscriptionKey)
-            ' The bearer token goes in the AvidAuthorization header, not the standard
-            ' Authorization header.
-            request.Headers.Add("AvidAuthorization", $"Bearer {avidToken}")
-            request.Headers.Add("Host", Host)
+                    request.Headers.Add("Ocp-Apim-Subscription-Key", SubscriptionKey)
+                    ' The bearer token goes in the AvidAuthorization header, not the standard
+                    ' Authorization header.
+                    request.Headers.Add("AvidAuthorization", $"Bearer {avidToken}")
+                    request.Headers.Add("Host", Host)
 
-            Try
+                    Try
 
-                Dim response = Await client.SendAsync(request).ConfigureAwait(False)
-                If Not response.IsSuccessStatusCode Then
+                        Using response = Await client.SendAsync(request).ConfigureAwait(False)
+                            If Not response.IsSuccessStatusCode Then
 
-                    Return False
+                                Return False
 
-                End If
+                            End If
 
-                Dim json = Await response.Content.ReadAsStringAsync().ConfigureAwait(False)
+                            Dim json = Await response.Content.ReadAsStringAsync().ConfigureAwait(False)
 
-                Return True
+                            Return True
+                        End Using
 
-            Catch ex As Exception
+                    Catch ex As Exception
 
-                Return False
-            End Try
+                        Return False
+                    End Try
+                End Using
+            End Using
 
         End Function
 
@@ -158,31 +166,34 @@ Namespace Avid
 
             End If
 
-            Dim client As New HttpClient()
-            Dim request As New HttpRequestMessage(HttpMethod.Get, $"{Url}/payments/{paymentId}/proofofpayment?code=")
+            Using client As New HttpClient()
+                Using request As New HttpRequestMessage(HttpMethod.Get, $"{Url}/payments/{paymentId}/proofofpayment?code=")
 
-            request.Headers.Add("Ocp-Apim-Subscription-Key", SubscriptionKey)
-            request.Headers.Add("AvidAuthorization", $"Bearer {avidToken}")
-            request.Headers.Add("Host", Host)
+                    request.Headers.Add("Ocp-Apim-Subscription-Key", SubscriptionKey)
+                    request.Headers.Add("AvidAuthorization", $"Bearer {avidToken}")
+                    request.Headers.Add("Host", Host)
 
-            Try
+                    Try
 
-                Dim response = Await client.SendAsync(request).ConfigureAwait(False)
-                If Not response.IsSuccessStatusCode Then
+                        Using response = Await client.SendAsync(request).ConfigureAwait(False)
+                            If Not response.IsSuccessStatusCode Then
 
-                    Return Nothing
+                                Return Nothing
 
-                End If
+                            End If
 
-                Dim json = Await response.Content.ReadAsStringAsync().ConfigureAwait(False)
+                            Dim json = Await response.Content.ReadAsStringAsync().ConfigureAwait(False)
 
-                Return Newtonsoft.Json.JsonConvert.DeserializeObject(Of ProofOfPaymentModel)(json)
+                            Return Newtonsoft.Json.JsonConvert.DeserializeObject(Of ProofOfPaymentModel)(json)
+                        End Using
 
-            Catch ex As Exception
+                    Catch ex As Exception
 
-                Return Nothing
+                        Return Nothing
 
-            End Try
+                    End Try
+                End Using
+            End Using
 
         End Function
 
@@ -195,31 +206,34 @@ Namespace Avid
 
             End If
 
-            Dim client As New HttpClient()
-            Dim request As New HttpRequestMessage(HttpMethod.Post, $"{Url}/authorizations")
+            Using client As New HttpClient()
+                Using request As New HttpRequestMessage(HttpMethod.Post, $"{Url}/authorizations")
 
-            request.Headers.Add("Ocp-Apim-Subscription-Key", SubscriptionKey)
+                    request.Headers.Add("Ocp-Apim-Subscription-Key", SubscriptionKey)
 
-            Dim formContent As New List(Of KeyValuePair(Of String, String)) From {
-                New KeyValuePair(Of String, String)("grant_type", "password"),
-                New KeyValuePair(Of String, String)("username", Username),
-                New KeyValuePair(Of String, String)("password", System.Text.Encoding.UTF8.GetString(Convert.FromBase64String(Password)))
-            }
+                    Dim formContent As New List(Of KeyValuePair(Of String, String)) From {
+                        New KeyValuePair(Of String, String)("grant_type", "password"),
+                        New KeyValuePair(Of String, String)("username", Username),
+                        New KeyValuePair(Of String, String)("password", System.Text.Encoding.UTF8.GetString(Convert.FromBase64String(Password)))
+                    }
 
-            Dim encodedContent As New FormUrlEncodedContent(formContent)
-            request.Content = encodedContent
+                    Dim encodedContent As New FormUrlEncodedContent(formContent)
+                    request.Content = encodedContent
 
-            Dim response = Await client.SendAsync(request).ConfigureAwait(False)
-            If Not response.IsSuccessStatusCode Then
+                    Using response = Await client.SendAsync(request).ConfigureAwait(False)
+                        If Not response.IsSuccessStatusCode Then
 
-                Return String.Empty
+                            Return String.Empty
 
-            End If
+                        End If
 
-            Dim json = Await response.Content.ReadAsStringAsync().ConfigureAwait(False)
-            Dim authResponse = Newtonsoft.Json.JsonConvert.DeserializeObject(Of AuthorizationResponseModel)(json)
+                        Dim json = Await response.Content.ReadAsStringAsync().ConfigureAwait(False)
+                        Dim authResponse = Newtonsoft.Json.JsonConvert.DeserializeObject(Of AuthorizationResponseModel)(json)
 
-            Return authResponse.access_token
+                        Return authResponse.access_token
+                    End Using
+                End Using
+            End Using
 
         End Function
 
