@@ -839,12 +839,12 @@ Public Class Bank
     End Function
 
     ''' <summary>
-    ''' Returns True whatever ExecuteSQL reports. Any error text is only left in eMsg.
+    ''' Returns False when ExecuteSQL reports a failure, with the error text left in eMsg.
     ''' </summary>
     Public Function Delete(ByRef eMsg As String) As Boolean
         Dim sSQL As String = ""
         sSQL = "EXEC DeleteBank " & iNull(mBankID, 1, True) & ", " & iNull(gUsr.RefID, 1, True)
-        DT.ExecuteSQL(sSQL, eMsg)
+        If Not DT.ExecuteSQL(sSQL, eMsg) Then Return False
         Return True
     End Function
 
