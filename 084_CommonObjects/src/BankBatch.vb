@@ -311,7 +311,6 @@ Public Class BankBatch
         Dim s As String = ""
         ' Unlike Save, this builds the EXEC text directly instead of using parameters.
         s = "EXEC DeleteBankBatch " & AlmeVo.xNullFunctions.iNull(mID, 1) & ", " & AlmeVo.xNullFunctions.iNull(mUserRefID, 1)
-        lDT.ExecuteSQL(s, eMsg)
-        Return True
+        Return lDT.ExecuteSQL(s, eMsg)
     End Function
 End Class
