@@ -474,7 +474,7 @@ Public Class BillingRecord
             ' and this record's ID.
             strSQL = "EXEC DeleteObject " & xNullFunctions.iNull(CType(29, ObjectTypes), 1) & ", " & xNullFunctions.iNull(mBillingRecordID, 1) & ", " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1)
 
-            Globals.DT.ExecuteSQL(strSQL, eMsg)
+            If Not Globals.DT.ExecuteSQL(strSQL, eMsg) Then Return False
             Return True
         Catch ex As Exception
             MethodTimeLogger.Fault(ex)
@@ -522,6 +522,7 @@ Public Class BillingRecord
     ''' </summary>
     Public Sub LoadTransactionItems(breload As Boolean)
         MethodTimeLogger.Enter($"breload {breload}")
+        Dim d As CaliberData.Data = Nothing
         Try
             ' Cached result. Without breload, an already filled list is returned as is, even
             ' if NextPostingDate or Amount changed since.
@@ -530,7 +531,7 @@ Public Class BillingRecord
             Else
                 Dim ds As New DataSet
                 Dim strSQL As String = ""
-                Dim d As New CaliberData.Data(mCNStr, mURL, mConnType)
+                d = New CaliberData.Data(mCNStr, mURL, mConnType)
                 Dim eMsg As String = ""
                 strSQL = "EXEC LoadBillingRecordTransactionItems " & xNullFunctions.iNull(mBillingRecordID, 1) & ", " & xNullFunctions.iNull(mBilledItemType, 1) & ", " & xNullFunctions.iNull(mTAcctID, 1) & ", " & xNullFunctions.dNull(mNextPostingDate, 1) & ", " & xNullFunctions.iNull(mPostingCodeID, 1) & ", " & xNullFunctions.decNull(mAmount, 1) & ", " & xNullFunctions.iNull(mClientID, 1)
                 d.SelectFill(strSQL, "BRI", ds, eMsg)
@@ -598,7 +599,7 @@ Public Class BillingRecord
                     End If
                     ' Rate per square foot for the whole amount. 10000 over 50000 sq ft gives
                     ' 0.2, so a 1200 sq ft unit is billed 240.00.
-                    dSQFTRent = (Me.mAmount / iSQFT)
+                    If iSQFT <> 0 Then dSQFTRent = (Me.mAmount / iSQFT)
                 ElseIf mCalcType > 0 Then
                     strSQL = "EXEC [LoadUnitBillingRecordItemFields] " & xNullFunctions.iNull(mClientID, 1)
                     If Not d.SelectFill(strSQL, "BRIF", ds, eMsg) Then
@@ -719,6 +720,8 @@ Public Class BillingRecord
         Catch ex As Exception
             MethodTimeLogger.Fault(ex)
             Throw
+        Finally
+            If d IsNot Nothing Then d.Dispose()
         End Try
     End Sub
 
