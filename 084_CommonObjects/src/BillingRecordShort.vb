@@ -204,8 +204,8 @@ Public Class BillingRecordShort
         If Not DT.SelectFill(SQL, "BRI", DS, Err) Then
             Exit Sub
         End If
-        ' dmultiplier is only set in this branch, so it stays 0 otherwise. Because TotalSQFT is an
-        ' Integer divisor of a Decimal, a total of 0 throws DivideByZeroException.
+        ' dmultiplier is only set in this branch, so it stays 0 otherwise. When TotalSQFT is 0,
+        ' the multiplier also stays 0.
         If mCalcType = -2 Then
             '*** If we are doing sqfoot based, get the total sqfoot
             SQL = "EXEC GetTotalSQFootage " & iNull(mClientID) & ", " & iNull(mBillingRecordID)
@@ -214,7 +214,7 @@ Public Class BillingRecordShort
                 Exit Sub
             Else
                 ' calculate the amount based on the total sq footage
-                dmultiplier = mAmount / TotalSQFT
+                If TotalSQFT <> 0 Then dmultiplier = mAmount / TotalSQFT
             End If
         ElseIf mCalcType > 0 Then
             ' load the unit parameter values
