@@ -80,6 +80,7 @@ Public Class BoardAdvancedOptions
     Sub LoadSelectedAccounts(strAccounts As String)
         Dim arAccounts = strAccounts.Split("|"c)
         mSelectedAccounts = New ArrayList
+        If strAccounts = "" Then Exit Sub
         For i = 0 To arAccounts.Length - 1
             mSelectedAccounts.Add(iNull(arAccounts(i)))
         Next
