@@ -134,7 +134,9 @@ Public Class Budget
                     bl.BudgetID = mBudgetID
                     ' Each line is written at once, while s is handed on and later run as one
                     ' batch.
-                    bl.Save(eMsg, s)
+                    If Not bl.Save(eMsg, s) Then
+                        Return False
+                    End If
                 Next
 
                 ' The budget and its lines are already stored by now. A False result here concerns
