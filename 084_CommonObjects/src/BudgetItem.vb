@@ -76,7 +76,7 @@ Public Class BudgetItem
                         & "VALUES (" & iNull(mBudgetLineID, 1) & ", " _
                         & iNull(mBudgetID, 1) & ", " _
                         & iNull(mMonth, 1) & ", " _
-                        & decNull(mAmount, 1) & ", " _
+                        & Convert.ToString(decNull(mAmount, 1), System.Globalization.CultureInfo.InvariantCulture) & ", " _
                         & iNull(gUsr.RefID, 1) & ")"
             arSQLS.Add(sSQL)
             Return True
