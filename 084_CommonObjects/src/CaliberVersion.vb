@@ -225,7 +225,7 @@ Public Class CaliberVersion
 
       listParams.Add(AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.VarChar, mVersionNumber, "@VersionNumber", ParameterDirection.Input, 20))
       listParams.Add(AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.Date, xNullFunctions.dNull(mVersionDate, 0, True), "@VersionDate", ParameterDirection.Input, 0))
-      listParams.Add(AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.VarChar, mURL, "@URL", ParameterDirection.Input, 20))
+      listParams.Add(AlmeVo.BuildParam.BuildParam(OleDb.OleDbType.VarChar, mURL, "@URL", ParameterDirection.Input, Len(mURL)))
 
       Return DirectCast(listParams.ToArray(GetType(OleDb.OleDbParameter)), OleDb.OleDbParameter())
 
