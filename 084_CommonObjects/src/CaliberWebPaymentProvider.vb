@@ -60,6 +60,7 @@ Public Class CaliberWebPaymentProvider
               "IsDefault = " & bNull(IsDefault, 1, True) & " " &
               "WHERE ProviderID = " & iNull(ProviderID, 1, True)
         DT.Update(SQL, ErrorMessage)
+        If ErrorMessage <> "" Then Throw New Exception(ErrorMessage)
 
         ' save every field
         For Each wpf In Me.Fields
