@@ -28,6 +28,7 @@ Public Class CaliberWebProviderFields
               "Value = " & sNull(Value, 1, True) & " " &
               "WHERE FieldID = " & iNull(FieldID, 1, True)
         DT.Update(SQL, ErrorMessage)
+        If ErrorMessage <> "" Then Throw New Exception(ErrorMessage)
     End Sub
 
 End Class
