@@ -123,7 +123,7 @@ Public Class CaliberWebSettings
             .LaunchInNewWindow = Me.LaunchInNewWindow,
             .PaymentProviderID = Me.PaymentProviderID,
             .PaymentProviderOptions = Me.PaymentProviderOptions,
-            .SelectedPaymentProviders = Me.SelectedPaymentProviders,
+            .SelectedPaymentProviders = If(Me.SelectedPaymentProviders Is Nothing, Nothing, New List(Of Integer)(Me.SelectedPaymentProviders)),
             .SendEmail = Me.SendEmail,
             .SettingID = Me.SettingID,
             .ShowFullScreen = Me.ShowFullScreen,
@@ -703,7 +703,7 @@ Public Class CaliberWebSettings
                 mClientID = cID
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Load Error")
         End Try
 
     End Sub
