@@ -138,7 +138,7 @@ Public Module CentralErrorHandler
         Try
             Dim f As System.Windows.Forms.Form = TryCast(owner, System.Windows.Forms.Form)
             ' Hides the main window so it doesn't linger while the process restarts.
-            If f IsNot Nothing Then f.Hide()
+            If f IsNot Nothing AndAlso bWillRestart Then f.Hide()
         Catch
         End Try
 
@@ -177,11 +177,22 @@ Public Module CentralErrorHandler
             Process.Start(System.Windows.Forms.Application.ExecutablePath, CaliberData.CrashRestartArgs.Build(Process.GetCurrentProcess().Id))
         Catch
             ' If we can't restart, keep this instance running
+            ShowOwnerFormAgain()
             Return
         End Try
 
         ' Exit this instance immediately — new instance is already launching.
         Environment.Exit(1)
+    End Sub
+
+    Private Sub ShowOwnerFormAgain()
+        Try
+            If System.Windows.Forms.Application.OpenForms.Count > 0 Then
+                Dim f As System.Windows.Forms.Form = System.Windows.Forms.Application.OpenForms(0)
+                If f.InvokeRequired Then f.Invoke(New Action(AddressOf f.Show)) Else f.Show()
+            End If
+        Catch
+        End Try
     End Sub
 
     ' -------------------------------------------------------------------------
