@@ -938,7 +938,9 @@ Public Class CheckSetting
         ' The values are concatenated into the SQL text rather than bound as parameters. All three
         ' are Integers, so the text contains only digits, commas and the procedure name.
         strDel = "EXEC DeleteObject " & 20 & ", " & iNull(mCheckSettingID, 1) & ", " & iNull(gUsr.RefID, 1)
-        DT.ExecuteSQL(strDel, eMsg)
+        If Not DT.ExecuteSQL(strDel, eMsg) Then
+            Return False
+        End If
 
         Return True
     End Function
