@@ -1860,7 +1860,7 @@ Public Class Client
             If dr.Table.Columns.Contains("CommonAreaCount") Then mCommonAreaCount = iNull(dr("CommonAreaCount"))
             If dr.Table.Columns.Contains("CheckNameOption") Then mCheckNameOption = iNull(dr("CheckNameOption"))
             If dr.Table.Columns.Contains("CheckNameOther") Then mCheckNameOther = sNull(dr("CheckNameOther"))
-            If dr.Table.Columns.Contains("AccountNumbersRun") Then mAccountNumbersRun = sNull(dr("AccountNumbersRun"))
+            If dr.Table.Columns.Contains("AccountNumbersRun") Then mAccountNumbersRun = bNull(dr("AccountNumbersRun"))
             If dr.Table.Columns.Contains("WorkingCapital") Then mWorkingCapital = decNull(dr("WorkingCapital"))
             If dr.Table.Columns.Contains("EnableCentralDisbursing") Then mEnableCentralDisbursing = bNull(dr("EnableCentralDisbursing"))
             If dr.Table.Columns.Contains("UseSpecifiedRemitAddress") Then mUseSpecifiedRemitAddress = bNull(dr("UseSpecifiedRemitAddress"))
@@ -2280,7 +2280,11 @@ Public Class Client
                     If thisimage IsNot Nothing Then
                         Dim pic As New System.IO.MemoryStream
                         pic.Write(thisimage, 0, thisimage.Length)
-                        Dim picture As Bitmap = New Bitmap(pic)
+                        pic.Position = 0
+                        Dim picture As Bitmap
+                        Using src As New Bitmap(pic)
+                            picture = New Bitmap(src)
+                        End Using
                         pic.Flush()
                         pic.Close()
                         pic.Dispose()
