@@ -621,7 +621,9 @@ Public Class ClientContactXXX
             Dim mstream As New IO.MemoryStream(data.Length)
             mstream.Write(data, 0, data.Length)
 
-            mSignature = New Bitmap(mstream)
+            Dim tmpSignature As New Bitmap(mstream)
+            mSignature = New Bitmap(tmpSignature)
+            tmpSignature.Dispose()
             mstream.Close()
             mstream.Dispose()
 
@@ -636,7 +638,9 @@ Public Class ClientContactXXX
             Dim mstream As New IO.MemoryStream(data.Length)
             mstream.Write(data, 0, data.Length)
 
-            mPhoto = New Bitmap(mstream)
+            Dim tmpPhoto As New Bitmap(mstream)
+            mPhoto = New Bitmap(tmpPhoto)
+            tmpPhoto.Dispose()
             mstream.Close()
             mstream.Dispose()
 
@@ -659,6 +663,7 @@ Public Class ClientContactXXX
                 ' always JPEG whatever format mSignature came from.
                 Dim img As New Bitmap(CType(mSignature, System.Drawing.Image))
                 img.Save(mstream, System.Drawing.Imaging.ImageFormat.Jpeg)
+                img.Dispose()
                 data = mstream.ToArray
 
                 If DT.UploadObject(data, "ClientContacts", "ClientContactID", "Signature", mClientContactID, eMsg) Then
@@ -692,6 +697,7 @@ Public Class ClientContactXXX
                 Dim img As New Bitmap(CType(mPhoto, System.Drawing.Image))
                 ' Re-encoded as JPEG, as for the signature.
                 img.Save(mstream, System.Drawing.Imaging.ImageFormat.Jpeg)
+                img.Dispose()
                 data = mstream.ToArray
 
                 If DT.UploadObject(data, "ClientContacts", "ClientContactID", "Photo", mClientContactID, eMsg) Then
@@ -718,6 +724,9 @@ Public Class ClientContactXXX
         Dim ds As New DataSet
         Dim iSql As String = "EXEC LoadMembership " & iNull(mClientContactID, 1)
         Call DT.SelectFill(iSql, "LM", ds, eMsg)
+        If ds.Tables("LM") Is Nothing Then
+            Return False
+        End If
 
         ' The list is replaced, not merged, with the rows returned.
         mMemberOf.Clear()
@@ -733,6 +742,7 @@ Public Class ClientContactXXX
             li.EndDate = dNull(drw("EndDate"))
             mMemberOf.Add(li)
         Next
+        LoadMembership = True
     End Function
 
     ''' <summary>
