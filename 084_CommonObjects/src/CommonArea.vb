@@ -75,15 +75,15 @@ Public Class CommonArea
   Property PolyData() As String
     Get
       ' The list is built only while mPolyData is empty and is then cached. Later changes to
-      ' MappedArea.Poly are not seen here. Points (10,20),(30,40) give "10,20,30,40".
+      ' MappedArea.Poly are not seen here. Style 0 with points (10,20),(30,40) gives "0|10,20|30,40".
       If mPolyData = "" Then
         If Not mMappedArea Is Nothing Then
           If Not mMappedArea.Poly Is Nothing Then
             For i As Integer = 0 To mMappedArea.Poly.Length - 1
               If mPolyData = "" Then
-                mPolyData = mMappedArea.Poly(i).X & "," & mMappedArea.Poly(i).Y
+                mPolyData = mMappedArea.ShapeType & "|" & mMappedArea.Poly(i).X & "," & mMappedArea.Poly(i).Y
               Else
-                mPolyData &= "," & mMappedArea.Poly(i).X & "," & mMappedArea.Poly(i).Y
+                mPolyData &= "|" & mMappedArea.Poly(i).X & "," & mMappedArea.Poly(i).Y
               End If
             Next
           End If
