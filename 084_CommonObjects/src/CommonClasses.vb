@@ -476,7 +476,10 @@ Public Class NotificationProcess
         mStages.Clear()
 
         SQLStr = "EXEC LoadNotificationStages " & iNull(mProcessID)
-        DT.SelectFill(SQLStr, "NS", DS, eMsg)
+        If DT.SelectFill(SQLStr, "NS", DS, eMsg) = False Then
+            MsgBox(eMsg, vbExclamation, "Load Error")
+            Exit Sub
+        End If
         For Each dr As DataRow In DS.Tables("NS").Rows
             Dim stage As New NotificationStage(dr)
             mStages.Add(stage)
