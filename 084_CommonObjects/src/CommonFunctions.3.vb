@@ -33,7 +33,7 @@ Partial Public Class CommonFunctions
             act.DisplayOrder = iNull(dr("DisplayOrder"))
             act.ParentID = iNull(dr("ParentID"))
             act.Description = sNull(dr("Description"))
-            If dr("BankID") IsNot Nothing Then act.Bank = GetBank(iNull(dr("BankID")), ldt)
+            If Not IsDBNull(dr("BankID")) Then act.Bank = GetBank(iNull(dr("BankID")), ldt)
             act.BankAccountNumber = sNull(dr("BankAccountNumber"))
             act.CheckNumberSeries = iNull(dr("CheckNumberSeries"))
             act.StartingCheckNumber = iNull(dr("StartingCheckNumber"))
