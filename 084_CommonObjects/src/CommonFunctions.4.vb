@@ -203,6 +203,7 @@ Partial Public Class CommonFunctions
         End If
 
         ' retrieve the data for consumption
+        If ds.Tables("PC").Rows.Count = 0 Then Return Nothing
         Dim dr = ds.Tables("PC").Rows(0)
         Dim PrimaryContact As New Contact(New ConnectionParameters(ldt.ConnectionString, ldt.URL, ldt.ConnectionType, SharedObjects.Globals.gUsr), dr, False)
 
@@ -393,7 +394,7 @@ Partial Public Class CommonFunctions
         With ua
             If dr("UnitAccountID") IsNot Nothing Then .ID = CInt(dr("UnitAccountID"))
             If dr("AccountType") IsNot Nothing Then .AccountType = xNullFunctions.iNull(dr("AccountType"))
-            If dr("AccountNumber") IsNot Nothing Then .AccountNumber = xNullFunctions.iNull(dr("AccountNumber"))
+            If dr("AccountNumber") IsNot Nothing Then .AccountNumber = xNullFunctions.sNull(dr("AccountNumber"))
             If dr("PriorAccountNumber") IsNot Nothing Then .PriorAccountNumber = xNullFunctions.sNull(dr("PriorAccountNumber"))
             If dr("UnitID") IsNot Nothing Then .UnitID = xNullFunctions.iNull(dr("UnitID"))
             If dr("GroupID") IsNot Nothing Then .GroupID = xNullFunctions.iNull(dr("GroupID"))
