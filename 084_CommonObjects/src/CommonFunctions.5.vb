@@ -261,7 +261,7 @@ Partial Public Class CommonFunctions
         Else
             ' DateCreated is taken from the current time only on insert, and an update never
             ' changes it. The link's own DateCreated is not written in either case.
-            sql = $"INSERT INTO ImportLinkToBank (ImportDefID, BankID, DateCreated, TaskAgentFileTemplateId) VALUES ({link.ImportDefId}, {link.BankId}, '{Date.Now}', {link.TaskAgentFileTemplateId})"
+            sql = $"INSERT INTO ImportLinkToBank (ImportDefID, BankID, DateCreated, TaskAgentFileTemplateId) VALUES ({link.ImportDefId}, {link.BankId}, '{Date.Now.ToString("yyyyMMdd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture)}', {link.TaskAgentFileTemplateId})"
         End If
 
         If Not ldt.ExecuteSQL(sql, errMsg, Nothing) Then Throw New Exception(errMsg)
@@ -279,7 +279,7 @@ Partial Public Class CommonFunctions
         Dim ret As New List(Of ImportDefinition)
         Dim errMsg As String = ""
         Dim ds As New DataSet
-        ldt.SelectFill("SELECT ISNULL(ImportDefinitionID,0) AS ImportDefinitionID, ISNULL(DefinitionName,'') AS DefinitionName, DefinitionBlob, ISNULL(ImportTypeEnum,0) AS ImportTypeEnum, ISNULL(LockboxTAccountID,0) AS LockboxTAccountID, ISNULL(LockboxPostingCodeID,0) AS LockboxPostingCodeID, IsDeleted, CreatedBy, LastModified, ModifiedBy FROM ImportDefinitions WHERE ISNULL(IsDeleted, 0) = 0 AND ImportTypeEnum = 1", "DEFS", ds, errMsg)
+        If Not ldt.SelectFill("SELECT ISNULL(ImportDefinitionID,0) AS ImportDefinitionID, ISNULL(DefinitionName,'') AS DefinitionName, DefinitionBlob, ISNULL(ImportTypeEnum,0) AS ImportTypeEnum, ISNULL(LockboxTAccountID,0) AS LockboxTAccountID, ISNULL(LockboxPostingCodeID,0) AS LockboxPostingCodeID, IsDeleted, CreatedBy, LastModified, ModifiedBy FROM ImportDefinitions WHERE ISNULL(IsDeleted, 0) = 0 AND ImportTypeEnum = 1", "DEFS", ds, errMsg) Then Throw New Exception(errMsg)
 
         ' An empty result gives an empty list, never Nothing.
         If ds.Tables("DEFS").Rows.Count = 0 Then
