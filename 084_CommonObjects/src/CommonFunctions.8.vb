@@ -37,6 +37,7 @@ Partial Public Class CommonFunctions
             If Not ldt.ExecuteSP("[SaveBankAccountRequest2]", p, errMsg) Then
                 Throw New Exception(errMsg)
             End If
+            If Not IsDBNull(p(5).Value) AndAlso p(5).Value IsNot Nothing Then request.RequestId = p(5).Value
         Catch ex As Exception
             Throw
         End Try
@@ -257,11 +258,11 @@ Partial Public Class CommonFunctions
         Dim sql As String = ""
         Try
             ' Accounts whose account or client is deleted are excluded. ret starts at 0 and is
-            ' returned as is when the query throws.
+            ' returned as is when no client matches; an exception is passed to the caller.
             sql = "SELECT c.ClientID FROM Accounts a INNER JOIN Clients c ON c.ClientID = a.ClientID WHERE c.IsDeleted = 0 AND a.IsDeleted = 0 AND a.BankAccountNumber = " & sNull(BankAccountNumber, 1, True)
             localDT.SelectScalarInteger(sql, ret, ermsg)
         Catch ex As Exception
-            ermsg = ex.Message
+            Throw
         End Try
         Return ret
     End Function
