@@ -177,9 +177,9 @@ Partial Public Class CommonFunctions
       Try
          Dim eMsg As String = ""
          Dim updateSql As String = "EXEC SaveSetting " & xNullFunctions.sNull(SettingName, 1) & ", " & xNullFunctions.sNull(SettingValue, 1)
-         DT.ExecuteSQL(updateSql, eMsg)
+         If Not DT.ExecuteSQL(updateSql, eMsg) Then Return False
       Catch ex As Exception
-         ' False is returned only when an exception is thrown.
+         ' False is returned when the save fails or an exception is thrown.
          Return False
       End Try
       Return True
@@ -294,6 +294,8 @@ Partial Public Class CommonFunctions
                sClient.Send(Msg)
             Catch subEx As Exception
                eMsg = subEx.Message
+               Msg.Dispose()
+               sClient.Dispose()
                ' The first failed send stops the loop, so recipients earlier in the list have
                ' already been sent their message.
                Return False
@@ -301,6 +303,7 @@ Partial Public Class CommonFunctions
             Msg.Dispose()
             Msg = Nothing
          Next
+         sClient.Dispose()
       Catch ex As Exception
          eMsg = ex.Message
          Return False
