@@ -213,6 +213,9 @@ Public Class MaintenanceCompanyInvoice
         mInvoiceNumber = AlmeVo.xNullFunctions.sNull(dr.Item("InvoiceNumber"))
         mInvoiceDate = AlmeVo.xNullFunctions.dNull(dr.Item("InvoiceDate"))
         mAmount = AlmeVo.xNullFunctions.decNull(dr.Item("Amount"))
+        If dr.Table IsNot Nothing AndAlso dr.Table.Columns.Contains("DueDate") Then
+            mDueDate = AlmeVo.xNullFunctions.dNull(dr.Item("DueDate"))
+        End If
         mDescription = AlmeVo.xNullFunctions.sNull(dr.Item("Description"))
     End Sub
 
@@ -258,7 +261,9 @@ Public Class MaintenanceCompanyInvoice
                 ' This overwrites any invoice ID the item already had, so an item in this list
                 ' always saves under this invoice.
                 item.MCInvoiceID = mMCInvoiceID
-                item.Save(eMsg)
+                If Not item.Save(eMsg) Then
+                    Return False
+                End If
             Next
 
             Return True
@@ -460,7 +465,10 @@ Public Class MaintenanceCompanyInvoiceLineItem
             ' two inserts, (12, 5) and (12, 9). An empty list inserts nothing.
             For i As Integer = 0 To mDetails.Count - 1
                 sSQL = "INSERT INTO MaintenanceCompanyLineItemDetails (MCLineItemID, TMID) VALUES (" & AlmeVo.xNullFunctions.iNull(mMCLineItemID) & ", " & AlmeVo.xNullFunctions.iNull(mDetails(i)) & ")"
-                DT.ExecuteSQL(sSQL, eMsg)
+                If Not DT.ExecuteSQL(sSQL, eMsg) Then
+                    MsgBox(eMsg, MsgBoxStyle.Exclamation, "Save Error")
+                    Return False
+                End If
             Next
 
             Return True
@@ -518,7 +526,7 @@ Public Class TaxType
     Public Sub New(ByVal dr As DataRow)
         mMLocID = AlmeVo.xNullFunctions.iNull(dr.Item("MLocID"))
         mLocation = AlmeVo.xNullFunctions.sNull(dr.Item("Location"))
-        mSalesTax = AlmeVo.xNullFunctions.sNull(dr.Item("SalesTax"))
+        mSalesTax = AlmeVo.xNullFunctions.decNull(dr.Item("SalesTax"))
     End Sub
     Private Function LoadDBParams() As System.Data.OleDb.OleDbParameter()
 
