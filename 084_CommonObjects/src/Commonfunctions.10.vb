@@ -116,8 +116,8 @@ Partial Public Class CommonFunctions
             xlWorkBooks.Close()
             xlApp.Quit()
 
-            xlApp = Nothing
             releaseObject(xlApp)
+            xlApp = Nothing
 
             ' A ProcessStartInfo built from a file path opens the workbook through its shell file
             ' association.
@@ -125,6 +125,9 @@ Partial Public Class CommonFunctions
 
             System.Diagnostics.Process.Start(startInfo)
         Catch ex As Exception
+            If xlApp Is Nothing Then
+                Throw
+            End If
             xlApp.WindowState = Microsoft.Office.Interop.Excel.XlWindowState.xlNormal
             xlApp.Visible = True
         End Try
@@ -368,6 +371,9 @@ Partial Public Class CommonFunctions
         executeStatement = "EXEC LoadUnitAccount " & xNullFunctions.iNull(unitAccountId)
 
         DT.SelectFill(executeStatement, "UA", ds, errMessage)
+        If Not String.IsNullOrEmpty(errMessage) Then
+            Throw New Exception(errMessage)
+        End If
 
         ' Only the first row is used. When no row comes back, Nothing is returned.
         For Each eDR In ds.Tables("UA").Rows
@@ -388,7 +394,10 @@ Partial Public Class CommonFunctions
         statement = "SELECT BankAccountNumber FROM dbo.Accounts A INNER JOIN dbo.ARTransactions B ON A.AccountID = B.DebitAccountID AND B.ARTransactionID = " & xNullFunctions.iNull(Id)
         errorMessage = ""
 
-        DT.SelectScalarString(statement, errorMessage, retObj)
+        DT.SelectScalarString(statement, retObj, errorMessage)
+        If Not String.IsNullOrEmpty(errorMessage) Then
+            Throw New Exception(errorMessage)
+        End If
 
         Return retObj
     End Function
