@@ -2296,7 +2296,9 @@ Public Class CompanyManagement
           If Not fb Is Nothing Then
             Dim ms As New MemoryStream
             ms.Write(fb, 0, fb.Length)
-            Dim bm As Bitmap = New Bitmap(ms)
+            Dim src As Bitmap = New Bitmap(ms)
+            Dim bm As Bitmap = New Bitmap(src)
+            src.Dispose()
             ms.Flush()
             ms.Close()
             ms.Dispose()
