@@ -517,7 +517,7 @@ End Class
 Public Class ContactGroup
     Private mGroupID As Integer = 0
     Private mClientID As Integer = 0
-    Private mGroupName As String = 0
+    Private mGroupName As String = ""
     Private mArcCommittee As Boolean = False
     Private mUserRefID As Integer = 0
     Private mIncludeInBeneficialOwnerFilings As Boolean = False
