@@ -110,14 +110,15 @@ Public Class DataGridViewCheckAndTextCell
     ''' </summary>
     Public Shadows ReadOnly Property Width() As Integer
         Get
-            Dim tempPnl As New Panel
-            Dim tempGraphic As Graphics = tempPnl.CreateGraphics
             Dim lCix As Integer = 5
-            ' Width is 22 for the checkbox, plus the measured text, plus 5 of padding. For
-            ' example, text measuring 60 gives 87. With no text the width is 5. Text is measured
-            ' with the grid's default font, not Font, so DataGrid must be set before reading this.
-            If mText IsNot Nothing Then lCix = CInt(22 + tempGraphic.MeasureString(mText, mDG.DefaultCellStyle.Font).Width + 5)
-            tempPnl.Dispose()
+            Using tempPnl As New Panel
+                Using tempGraphic As Graphics = tempPnl.CreateGraphics
+                    ' Width is 22 for the checkbox, plus the measured text, plus 5 of padding. For
+                    ' example, text measuring 60 gives 87. With no text the width is 5. Text is measured
+                    ' with the grid's default font, not Font, so DataGrid must be set before reading this.
+                    If mText IsNot Nothing Then lCix = CInt(22 + tempGraphic.MeasureString(mText, mDG.DefaultCellStyle.Font).Width + 5)
+                End Using
+            End Using
             Return lCix
         End Get
     End Property
@@ -140,10 +141,12 @@ Public Class DataGridViewCheckAndTextCell
         ' The first paint fills Font and Color from the cell style. Those values are then kept for
         ' later paints.
         If mFont Is Nothing Then mFont = cellStyle.Font
+        Dim drawColor As Color = mColor
         If mEnabled = False Then
-            mColor = Color.Gray
+            drawColor = Color.Gray
         ElseIf mColor.Equals(Color.Empty) = True Then
             mColor = cellStyle.ForeColor
+            drawColor = mColor
         End If
         Dim rState As CheckBoxState
         Dim tBool As Boolean
@@ -172,7 +175,9 @@ Public Class DataGridViewCheckAndTextCell
         End If
 
         ' The fill is inset by 1 pixel on each side so the grid lines stay visible.
-        graphics.FillRectangle(New SolidBrush(bgColor), cellBounds.X + 1, cellBounds.Y + 1, cellBounds.Width - 2, cellBounds.Height - 2)
+        Using bgBrush As New SolidBrush(bgColor)
+            graphics.FillRectangle(bgBrush, cellBounds.X + 1, cellBounds.Y + 1, cellBounds.Width - 2, cellBounds.Height - 2)
+        End Using
         CheckBoxRenderer.DrawCheckBox(graphics, ptThumbTopLeft, rState)
 
 
@@ -181,7 +186,9 @@ Public Class DataGridViewCheckAndTextCell
         ' base cell.
         ptText.X = cellBounds.X + lCheckRect.Right + 2
 
-        graphics.DrawString(mText, mFont, New SolidBrush(mColor), ptText)
+        Using textBrush As New SolidBrush(drawColor)
+            graphics.DrawString(mText, mFont, textBrush, ptText)
+        End Using
     End Sub
 
 End Class
