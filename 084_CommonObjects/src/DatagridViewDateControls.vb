@@ -22,7 +22,7 @@ Public Class DataGridDatePickerControl
             Return MyBase.CellTemplate
         End Get
         Set(ByVal value As DataGridViewCell)
-            If value IsNot Nothing AndAlso Not value.[GetType]().IsAssignableFrom(GetType(CalendarCell)) Then
+            If value IsNot Nothing AndAlso Not GetType(CalendarCell).IsAssignableFrom(value.[GetType]()) Then
                 Throw New InvalidCastException("Must be a CalendarCell")
             End If
             MyBase.CellTemplate = value
