@@ -35,6 +35,8 @@ Public Class DelinquencyAction
 
     Private mARDelinquencyIDs As ArrayList
     Private mBatchID As Integer = 0
+    Private mLinksPending As Boolean = False
+    Private mLinkedCount As Integer = 0
     ''' <summary>
     ''' Defaults to the enum member with value 0 until set or read from a MailingType column.
     ''' </summary>
@@ -363,10 +365,15 @@ Public Class DelinquencyAction
                 ' stay last in LoadDBParams. A null result becomes 0.
                 mDelinquencyActionID = CInt(xNullFunctions.iNull(params(params.Length - 1).Value, 0, True))
 
-                ' Link rows are written only when the action is first inserted. Saving an existing
-                ' action again leaves its account links as they are.
+                ' Link rows are written when the action is first inserted, and on a later Save only
+                ' for links not yet written. Otherwise an existing action keeps its account links.
                 If isNew = True Then
-                    For Each lDelinquencyID As Integer In mArDelinquencyIDs
+                    mLinksPending = True
+                    mLinkedCount = 0
+                End If
+                If mLinksPending Then
+                    For i As Integer = mLinkedCount To mArDelinquencyIDs.Count - 1
+                        Dim lDelinquencyID As Integer = CInt(mArDelinquencyIDs(i))
                         Dim actionParams As System.Data.OleDb.OleDbParameter() =
                             CType((New ArrayList() From {
                                 BuildParam.BuildParam(OleDb.OleDbType.Integer, mDelinquencyActionID, "@DelinquencyActionID", ParameterDirection.Input, 0),
@@ -376,7 +383,9 @@ Public Class DelinquencyAction
                         ' The first failing link stops the loop and returns False with erMsg set.
                         ' Links written earlier in the loop are not undone here.
                         If Not LocalDT.ExecuteSP("SaveDelinquencyActionLink", actionParams, erMsg) Then Return False
+                        mLinkedCount = i + 1
                     Next
+                    mLinksPending = False
                 End If
             Catch ex As Exception
                 erMsg = ex.Message
