@@ -128,6 +128,7 @@ Public Class DelinquencyFee
             Return mPercentage
         End Get
         Set(ByVal value As Boolean)
+			If mPercentage <> value Then mChanged = True
 			mPercentage = value
         End Set
     End Property
