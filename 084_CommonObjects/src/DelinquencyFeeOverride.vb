@@ -202,7 +202,7 @@ Imports System.Data.OleDb
 
             ' This reads the last parameter by position. It is @NewID only while @NewID stays last
             ' in LoadDBPararms.
-            mFeeID = iNull(Params(Params.Length - 1).Value, , True)
+            mOverrideID = iNull(Params(Params.Length - 1).Value, , True)
         Catch ex As Exception
             erMsg = ex.Message
             Return False
