@@ -252,8 +252,8 @@ Imports SharedObjects
         Dim sw As Stopwatch = Stopwatch.StartNew()
 
         Try
-            ' Exceptions from the count are caught here and returned as False, so they do not
-            ' reach the outer Catch.
+            ' Exceptions from the count are caught here and thrown again, so they reach the
+            ' outer Catch.
             Try
                 Dim Count As Integer = 0
                 Dim parameters As New ArrayList
@@ -268,10 +268,10 @@ Imports SharedObjects
 
             Catch ex As Exception
                 ' erMsg is passed ByVal, so this message and any message from
-                ' ExecuteSPScalarInteger never reach the caller. False means either no items
-                ' or a failed query.
+                ' ExecuteSPScalarInteger never reach the caller. The exception is thrown
+                ' again so a failed query is not taken as no items.
                 erMsg = ex.ToString
-                Return False
+                Throw
             End Try
         Catch ex As Exception
             MethodTimeLogger.Fault(GetType(DelinquencyProcess).GetMethod("DoIStillHaveAnyDelinquencyItems", New Type() {GetType(String)}), ex)
@@ -356,9 +356,10 @@ Imports SharedObjects
 
             Dim eMsg As String = ""
             ' The copy starts with ProcessID 0, so this inserts a new row and then stores
-            ' ProcessOrder = dispOrder. The Boolean results of this and the later saves are
-            ' not checked. eMsg keeps only the message from the last call that set it.
-            c.Save(eMsg)
+            ' ProcessOrder = dispOrder. If this save fails (its message box has said why),
+            ' nothing further is saved and Nothing is returned. The Boolean results of the later
+            ' saves are not checked. eMsg keeps only the message from the last call that set it.
+            If Not c.Save(eMsg) Then Return Nothing
 
             'and we update the ProcessIDs of the stages & fee items to that of the new Process
             For Each ds As DelinquencyStage In c.Stages
