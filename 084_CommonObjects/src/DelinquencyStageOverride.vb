@@ -18,7 +18,7 @@ Public Class DelinquencyStageOverride
 
     ''' <summary>
     ''' DBNull in these fields means "inherit from the base stage". Nothing means the field was
-    ''' never loaded. LoadDBParameters replaces only DBNull.
+    ''' never loaded. LoadDBParameters replaces both with the base stage value.
     ''' </summary>
     Private mSendLetter, mSendToAllUnitAddressess, mCollateStatementsAndLetters, mSendLetterOptional, mSendStatement, mSendStatementOptional, mStatementNote, mStatementHold, mIncludeCoupon, mTemplateID, mAssessFine As Object
     Private mFollowUpDays, mDisplayOrder As Object
@@ -346,7 +346,7 @@ Public Class DelinquencyStageOverride
         Get
             ' The field holds DBNull only when it was loaded from a row. Until then it holds
             ' Nothing.
-            If mbAmountCalculationType Is DBNull.Value Then
+            If mbAmountCalculationType Is Nothing OrElse mbAmountCalculationType Is DBNull.Value Then
                 Return mDelStage.AmountCalculationType
             Else
                 Return CType(mbAmountCalculationType, DelinquencyAmountCalculationTypes)
@@ -424,7 +424,7 @@ Public Class DelinquencyStageOverride
     ''' List controls show an item's ToString, so a list of overrides displays template names.
     ''' </summary>
     Public Overrides Function ToString() As String
-        Return TemplateName
+        Return sNull(TemplateName)
     End Function
 
     ''' <summary>
@@ -499,9 +499,9 @@ Public Class DelinquencyStageOverride
             miColligoFirmID = iNull(dr("iColligoFirmID"))
         End If
         If dr.Table.Columns.Contains("DoNotSendViolation") Then
-            ' bNull turns DBNull into a Boolean here, so the fill from the base stage in
-            ' LoadDBParameters never applies to this field once the column is present.
-            mDoNotSendViolation1 = bNull(dr("DoNotSendViolation"))
+            ' The raw value is kept, so DBNull is still filled from the base stage in
+            ' LoadDBParameters.
+            mDoNotSendViolation1 = dr("DoNotSendViolation")
         End If
         If dr.Table.Columns.Contains("MailingType") AndAlso iNull(dr("MailingType")) IsNot Nothing Then
             mMailingType = CType(iNull(dr("MailingType")), DelinquencyMailingTypes)
@@ -522,68 +522,68 @@ Public Class DelinquencyStageOverride
     End Sub
     ''' <summary>
     ''' Builds the parameters for SaveDelinquencyOverride. It first overwrites every field still
-    ''' holding DBNull with the base stage's value, so each comparison further down sees a concrete
+    ''' holding DBNull or Nothing with the base stage's value, so each comparison further down sees a concrete
     ''' value. After this runs, the object no longer holds DBNull for those fields.
     ''' </summary>
     Private Function LoadDBParameters() As OleDbParameter()
-        If mSendLetter Is DBNull.Value Then
+        If mSendLetter Is Nothing OrElse mSendLetter Is DBNull.Value Then
             mSendLetter = mDelStage.SendLetter
         End If
-        If mSendLetterOptional Is DBNull.Value Then
+        If mSendLetterOptional Is Nothing OrElse mSendLetterOptional Is DBNull.Value Then
             mSendLetterOptional = mDelStage.SendLetterOptional
         End If
-        If mSendStatement Is DBNull.Value Then
+        If mSendStatement Is Nothing OrElse mSendStatement Is DBNull.Value Then
             mSendStatement = mDelStage.SendStatement
         End If
-        If mSendStatementOptional Is DBNull.Value Then
+        If mSendStatementOptional Is Nothing OrElse mSendStatementOptional Is DBNull.Value Then
             mSendStatementOptional = mDelStage.SendStatementOptional
         End If
-        If mStatementHold Is DBNull.Value Then
+        If mStatementHold Is Nothing OrElse mStatementHold Is DBNull.Value Then
             mStatementHold = mDelStage.StatementHold
         End If
-        If mStatementNote Is DBNull.Value Then
+        If mStatementNote Is Nothing OrElse mStatementNote Is DBNull.Value Then
             mStatementNote = mDelStage.StatementNote
         End If
-        If mIncludeCoupon Is DBNull.Value Then
+        If mIncludeCoupon Is Nothing OrElse mIncludeCoupon Is DBNull.Value Then
             mIncludeCoupon = mDelStage.IncludeCoupon
         End If
-        If mOverrideMailMatrix Is DBNull.Value Then
+        If mOverrideMailMatrix Is Nothing OrElse mOverrideMailMatrix Is DBNull.Value Then
             mOverrideMailMatrix = mDelStage.OverrideMailMatrix
         End If
-        If mTemplateID Is DBNull.Value Then
+        If mTemplateID Is Nothing OrElse mTemplateID Is DBNull.Value Then
             mTemplateID = mDelStage.TemplateID
         End If
-        If mAssessFine Is DBNull.Value Then
+        If mAssessFine Is Nothing OrElse mAssessFine Is DBNull.Value Then
             mAssessFine = mDelStage.AssessFine
         End If
-        If mFollowUpDays Is DBNull.Value Then
+        If mFollowUpDays Is Nothing OrElse mFollowUpDays Is DBNull.Value Then
             mFollowUpDays = mDelStage.FollowUpDays
         End If
-        If mDisplayOrder Is DBNull.Value Then
+        If mDisplayOrder Is Nothing OrElse mDisplayOrder Is DBNull.Value Then
             mDisplayOrder = mDelStage.DisplayOrder
         End If
-        If mDoNotAcceptPayment Is DBNull.Value Then
+        If mDoNotAcceptPayment Is Nothing OrElse mDoNotAcceptPayment Is DBNull.Value Then
             mDoNotAcceptPayment = mDelStage.DoNotAcceptPayment
         End If
-        If mDoNotSendViolation1 Is DBNull.Value Then
+        If mDoNotSendViolation1 Is Nothing OrElse mDoNotSendViolation1 Is DBNull.Value Then
             mDoNotSendViolation1 = mDelStage.DoNotSendViolation
         End If
-        If mDoNotAllowWebLogin Is DBNull.Value Then
+        If mDoNotAllowWebLogin Is Nothing OrElse mDoNotAllowWebLogin Is DBNull.Value Then
             mDoNotAllowWebLogin = mDelStage.DoNotAllowWebLogin
         End If
-        If mShowOnReports Is DBNull.Value Then
+        If mShowOnReports Is Nothing OrElse mShowOnReports Is DBNull.Value Then
             mShowOnReports = mDelStage.ShowOnReports
         End If
-        If mManualStage Is DBNull.Value Then
+        If mManualStage Is Nothing OrElse mManualStage Is DBNull.Value Then
             mManualStage = mDelStage.ManualStage
         End If
-        If mResaleStatusID Is DBNull.Value Then
+        If mResaleStatusID Is Nothing OrElse mResaleStatusID Is DBNull.Value Then
             mResaleStatusID = mDelStage.ResaleStatusID
         End If
-        If mAutoClose Is DBNull.Value Then
+        If mAutoClose Is Nothing OrElse mAutoClose Is DBNull.Value Then
             mAutoClose = mDelStage.AutoClose
         End If
-        If mSendToAllUnitAddressess Is DBNull.Value Then
+        If mSendToAllUnitAddressess Is Nothing OrElse mSendToAllUnitAddressess Is DBNull.Value Then
             mSendToAllUnitAddressess = mDelStage.SendToAllUnitAddressess
         End If
         ' This field also checks for Nothing, because the constructor leaves it unset when the
@@ -591,26 +591,29 @@ Public Class DelinquencyStageOverride
         If mCollateStatementsAndLetters Is Nothing OrElse mCollateStatementsAndLetters Is DBNull.Value Then
             mCollateStatementsAndLetters = mDelStage.CollateStatementsAndLetters
         End If
-        If mbAmountCalculationType Is DBNull.Value Then
+        If mbAmountCalculationType Is Nothing OrElse mbAmountCalculationType Is DBNull.Value Then
             mbAmountCalculationType = mDelStage.AmountCalculationType
         End If
-        If mbAdvanceIf Is DBNull.Value Then
+        If mbAdvanceIf Is Nothing OrElse mbAdvanceIf Is DBNull.Value Then
             mbAdvanceIf = mDelStage.AdvanceIf
         End If
-        If mAdvanceMinimumAmount Is DBNull.Value Then
+        If mAdvanceMinimumAmount Is Nothing OrElse mAdvanceMinimumAmount Is DBNull.Value Then
             mAdvanceMinimumAmount = mDelStage.AdvanceMinimumAmount
         End If
-        If mbRepeatIf Is DBNull.Value Then
+        If mbRepeatIf Is Nothing OrElse mbRepeatIf Is DBNull.Value Then
             mbRepeatIf = mDelStage.RepeatIf
         End If
-        If mRepeatMinimumAmount Is DBNull.Value Then
+        If mRepeatMinimumAmount Is Nothing OrElse mRepeatMinimumAmount Is DBNull.Value Then
             mRepeatMinimumAmount = mDelStage.RepeatMinimumAmount
         End If
-        If mbNoActionIf Is DBNull.Value Then
+        If mbNoActionIf Is Nothing OrElse mbNoActionIf Is DBNull.Value Then
             mbNoActionIf = mDelStage.NoActionIf
         End If
-        If mNoActionMinimumAmount Is DBNull.Value Then
+        If mNoActionMinimumAmount Is Nothing OrElse mNoActionMinimumAmount Is DBNull.Value Then
             mNoActionMinimumAmount = mDelStage.NoActionMinimumAmount
+        End If
+        If Not mMailingType.HasValue Then
+            mMailingType = mDelStage.MailingType
         End If
 
 
@@ -666,8 +669,8 @@ Public Class DelinquencyStageOverride
 
         Dim params As OleDbParameter() = LoadDBParameters()
 
-        ' A parameter left as Nothing is not passed as a database null by OLE DB. Any field that
-        ' was never set, and so was not filled from the base stage, is turned into DBNull here.
+        ' A parameter left as Nothing is not passed as a database null by OLE DB. Any parameter
+        ' still holding Nothing is turned into DBNull here.
         For Each param As OleDbParameter In params
             If param.Value Is Nothing Then
                 param.Value = DBNull.Value
@@ -705,7 +708,7 @@ Public Class DelinquencyStageOverride
                 ", " & "DisplayOrder = " & IIf(mDelStage.DisplayOrder = mDisplayOrder, "NULL", iNull(mDisplayOrder, 1)) &
                 ", " & "DoNotAcceptPayment = " & IIf(mDelStage.DoNotAcceptPayment = mDoNotAcceptPayment, "NULL", bNull(mDoNotAcceptPayment, 1)) &
             ", " & "DoNotSendViolation = " & IIf(mDelStage.DoNotSendViolation = mDoNotSendViolation1, "NULL", bNull(mDoNotSendViolation1, 1)) &
-                ", " & "MailingType = " & IIf(mDelStage.MailingType = mMailingType, "NULL", bNull(mMailingType, 1)) &
+                ", " & "MailingType = " & IIf(mDelStage.MailingType = mMailingType, "NULL", iNull(mMailingType, 1)) &
                 ", " & "DoNotAllowWebLogin = " & IIf(mDelStage.DoNotAllowWebLogin = mDoNotAllowWebLogin, "NULL", bNull(mDoNotAllowWebLogin, 1)) &
                 ", " & "ShowOnReports = " & IIf(mDelStage.ShowOnReports = mShowOnReports, "NULL", bNull(mShowOnReports, 1)) &
             ", " & "ManualStage = " & IIf(mDelStage.ManualStage = mManualStage, "NULL", bNull(mManualStage, 1)) &
