@@ -191,18 +191,19 @@ Public Class Deposit
             If mDepositID <= 0 Then mDepositID = xNullFunctions.iNull(mParams(mParams.Length - 1).Value, 0, True)
             ' Reading DepositItems here loads the items from the database if the list is empty,
             ' using the ID just set.
+            Dim allSaved As Boolean = True
             For Each di As DepositItem In DepositItems
                 di.DepositID = mDepositID
                 ' An exception from DepositItem.Save propagates out of this loop, so the remaining
                 ' items and all contributors are not saved.
-                di.Save(eMsg)
+                If Not di.Save(eMsg) Then allSaved = False
             Next
 
             For Each dc As DepositContributor In Contributors
                 dc.DepositID = mDepositID
-                dc.Save()
+                If Not dc.Save() Then allSaved = False
             Next
-            Return True
+            Return allSaved
         Else
             Return False
         End If
