@@ -136,13 +136,21 @@ Public Class DepositEntrySettings
     Private Sub Load()
         Dim defaultLoaded As Boolean = False
         If File.Exists(mFile) Then
+            Dim es As DepositEntrySettings = Nothing
             Dim fs As New FileStream(mFile, FileMode.Open)
-            Dim formatter As New BinaryFormatter
-            formatter.Binder = New SettingsBinder
-            ' If the file names any type outside the binder's list, Deserialize throws
-            ' SerializationException, and that exception propagates out of New.
-            Dim es As DepositEntrySettings = CType(formatter.Deserialize(fs), DepositEntrySettings)
-            fs.Close()
+            Try
+                Dim formatter As New BinaryFormatter
+                formatter.Binder = New SettingsBinder
+                ' If the file names any type outside the binder's list, Deserialize throws
+                ' SerializationException, and the defaults below are used instead.
+                es = CType(formatter.Deserialize(fs), DepositEntrySettings)
+            Catch ex As SerializationException
+                es = Nothing
+            Catch ex As InvalidCastException
+                es = Nothing
+            Finally
+                fs.Close()
+            End Try
 
             ' Defaults apply when the file is missing or deserializes to Nothing.
             If Not es Is Nothing Then
