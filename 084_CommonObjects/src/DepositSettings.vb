@@ -62,10 +62,14 @@ Public Class DepositSettings
         DT.Delete(sSQL, eMsg, 0)
 
         sSQL = "INSERT INTO Settings (SettingName, SettingValue) VALUES ('Dep_UseDepositSlips', " & bNull(mUseDepositSlips, 1, True) & ")"
+        eMsg = ""
         DT.Insert(sSQL, eMsg)
+        If eMsg <> "" Then Throw New ApplicationException(eMsg)
 
         sSQL = "INSERT INTO Settings (SettingName, SettingValue) VALUES ('Dep_AllowMultiple', " & bNull(mAllowMultiple, 1, True) & ")"
+        eMsg = ""
         DT.Insert(sSQL, eMsg)
+        If eMsg <> "" Then Throw New ApplicationException(eMsg)
 
     End Sub
 
