@@ -100,8 +100,7 @@ Public Class DepositSlipSetting
     Public Function Delete(ByRef DT As CaliberData.Data, ByRef eMsg As String) As Boolean
         ' Arguments are passed in this order: object type, record ID, user ID.
         Dim sql As String = "EXEC DeleteObject " & CType(20, AlmeVo.Enums.ObjectTypes) & ", " & xNullFunctions.iNull(mDepositSlipSettingID, 1, True) & ", " & xNullFunctions.iNull(gUsr.RefID, 1, True)
-        DT.ExecuteSQL(sql, eMsg, Nothing)
-        Return True
+        Return DT.ExecuteSQL(sql, eMsg, Nothing)
     End Function
 
 End Class
