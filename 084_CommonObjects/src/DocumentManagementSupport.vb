@@ -125,9 +125,11 @@ Public Class DocumentStorageOption
 
         sql = "INSERT INTO Settings (SettingName, SettingValue) VALUES ('Document_Storage_Option', " & AlmeVo.xNullFunctions.iNull(mDocMgmtOption) & ")"
         Globals.DT.Insert(sql, ErrorMessage)
+        If ErrorMessage <> "" Then Throw New Exception(ErrorMessage)
 
         sql = "INSERT INTO Settings (SettingName, SettingValue) VALUES ('Document_Storage_ExtraInfo', " & AlmeVo.xNullFunctions.sNull(extrainfo) & ")"
         Globals.DT.Insert(sql, ErrorMessage)
+        If ErrorMessage <> "" Then Throw New Exception(ErrorMessage)
 
     End Sub
 
@@ -288,6 +290,7 @@ Class FileDropTarget
                     NativeMethods.DragQueryFile(hDrop, fileindex, filename, filename.Capacity + 1)
                     filenames.Add(filename.ToString())
                 Next
+                NativeMethods.ReleaseStgMedium(medium)
             End If
         Catch ex As Exception
             Throw New Exception("Unable to determine the file name.", ex)
@@ -562,7 +565,7 @@ Class FileDropTarget
         Try
             ' Starts as E_FAIL. If every entry is a directory, nothing is saved and the drop
             ' counts as failed.
-            Dim result As Long = &H80004005L
+            Dim result As Long = &H80004005
             Dim medium As New NativeMethods.STGMEDIUM()
 
             If files.Length > 0 Then
@@ -636,7 +639,7 @@ Class FileDropTarget
                 ' An exception from a StreamDropped or StorageDropped handler is turned into
                 ' E_FAIL. This makes CopyFileContents stop at this file, and the medium is
                 ' still released below.
-                result = &H80004005L
+                result = &H80004005
             End Try
 
             ' The medium is released as soon as the handlers return. Handlers should therefore
