@@ -644,14 +644,19 @@ Imports System.Data.OleDb
                     System.IO.File.Copy(file, fChangeName, True)
                     fStream = New System.IO.FileStream(fChangeName, System.IO.FileMode.Open, System.IO.FileAccess.Read)
                 End Try
-                ReDim mBin(CInt(fStream.Length - 1))
-                fStream.Read(mBin, 0, CInt(fStream.Length))
-                fStream.Close()
-                fStream.Dispose()
+                Try
+                    ReDim mBin(CInt(fStream.Length - 1))
+                    fStream.Read(mBin, 0, CInt(fStream.Length))
+                Finally
+                    fStream.Close()
+                    fStream.Dispose()
+                End Try
             End If
             If Not mBin Is Nothing Then
                 mDocSize = IIf(mBin.Length >= 1000000, Format(mBin.Length / 1000000, "0.0") & " MB", IIf(mBin.Length >= 1000, Format(mBin.Length / 1000, "0.0") & " KB", mBin.Length & " B"))
-                DT.UploadObject(mBin, "Documents", "DocumentID", "DocBLOB", mID, eMsg)
+                If Not DT.UploadObject(mBin, "Documents", "DocumentID", "DocBLOB", mID, eMsg) Then
+                    Return False
+                End If
                 Return True
             Else
                 mDocSize = "0 B"
