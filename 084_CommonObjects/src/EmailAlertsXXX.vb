@@ -338,7 +338,7 @@ Public Class EmailAlertRecipientXXX
                         mEmailString = mEmailString & ";" & em
                     End If
                 Next
-            ElseIf mEmailString.Trim = ";" Or mEmailString.ToLower.Trim = "null;" Then
+            ElseIf mEmailString IsNot Nothing AndAlso (mEmailString.Trim = ";" Or mEmailString.ToLower.Trim = "null;") Then
                 mEmailString = ""
             End If
 
@@ -427,7 +427,7 @@ Public Class EmailAlertRecipientXXX
             Dim e As String = ems(i).Trim
             ' Entries are lowercased before the check, so addresses that differ only in case
             ' count as duplicates.
-            If Not mEmails.Contains(e.ToLower) Then
+            If e <> "" AndAlso Not mEmails.Contains(e.ToLower) Then
                 Emails.Add(e.ToLower)
                 If eml = "" Then
                     eml = e.ToLower
