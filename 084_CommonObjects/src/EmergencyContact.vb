@@ -203,7 +203,9 @@ Public Class EmergencyContact
         S = "EXEC DeleteObject " & xNullFunctions.iNull(Enums.ObjectTypes.EmergencyContact, 1) & ", " &
             xNullFunctions.iNull(mECID, 1) & ", " &
             xNullFunctions.iNull(gUsr.RefID, 1)
-        DT.ExecuteSQL(S, eMsg)
+        If (Not DT.ExecuteSQL(S, eMsg)) Then
+            Return False
+        End If
 
         Return True
     End Function
