@@ -510,10 +510,12 @@ Public Class Employee
                     mAssignedCostCenters.Add(xNullFunctions.iNull(dr("CostCenterID"), 0, True))
 
                 Next
+            Else
+                Throw New Exception(sError)
             End If
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
@@ -560,7 +562,9 @@ Public Class Employee
             ms.Position = 0
 
             Try
-                mSignature = New Bitmap(ms, True)
+                Using bLoaded As Bitmap = New Bitmap(ms, True)
+                    mSignature = New Bitmap(bLoaded)
+                End Using
             Catch ex As Exception
 
             End Try
@@ -581,6 +585,7 @@ Public Class Employee
 
             Dim bTmp As Bitmap = New Bitmap(bmp)
             bTmp.Save(ms, Imaging.ImageFormat.Jpeg)
+            bTmp.Dispose()
 
             mSigBin = ms.ToArray
 
@@ -627,16 +632,31 @@ Public Class Employee
             End If
 
             If mSignatureChanged = True Then
+                eMsg = ""
                 DT.UploadObject(mSigBin, "Employees", "EmployeeID", "Signature", mEmployeeID, eMsg)
+                If eMsg <> "" Then
+                    MsgBox(eMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                    Return False
+                End If
             End If
 
             If bAssignByCostCenters = True Then
                 sSQL = "DELETE FROM LinkUserToCostCenter WHERE EmployeeID = " & xNullFunctions.iNull(mEmployeeID, 1, True)
+                eMsg = ""
                 DT.Delete(sSQL, eMsg, 0)
+                If eMsg <> "" Then
+                    MsgBox(eMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                    Return False
+                End If
                 If mAssignByCostCenters = True Then
                     For Each CostCenterID As Integer In mAssignedCostCenters
                         sSQL = "INSERT INTO LinkUserToCostCenter (EmployeeID, CostCenterID) VALUES (" & xNullFunctions.iNull(mEmployeeID, 1, True) & ", " & xNullFunctions.iNull(CostCenterID, 1, True) & ")"
+                        eMsg = ""
                         DT.Insert(sSQL, eMsg)
+                        If eMsg <> "" Then
+                            MsgBox(eMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                            Return False
+                        End If
                     Next
                 End If
             End If
