@@ -273,7 +273,7 @@ Public Class EmployeeAssignmentsToObject
             If eID > 0 Then
                 tmpSQL = "EXEC LoadEmployee " & iNull(eID, 1, True)
                 ' When the query succeeds but returns no rows, the loop body never runs and the
-                ' contact fields keep whatever values they held before.
+                ' contact fields are cleared after it.
                 If DT.SelectFill(tmpSQL, "Employees", tmpDS, tmpMsg) Then
                     For Each dRow As DataRow In tmpDS.Tables("Employees").Rows
                         mEmployeeAddress1 = sNull(dRow!Address1, 0, True)
@@ -293,6 +293,17 @@ Public Class EmployeeAssignmentsToObject
                         ' Only the first returned row is used.
                         Exit Sub
                     Next
+                    mEmployeeAddress1 = ""
+                    mEmployeeAddress2 = ""
+                    mEmployeeCity = ""
+                    mEmployeeCountry = ""
+                    mEmployeeEmail = ""
+                    mEmployeeFax = ""
+                    mEmployeeName = ""
+                    mEmployeePhone = ""
+                    mEmployeeState = ""
+                    mEmployeeTitle = ""
+                    mEmployeeZip = ""
                 Else
                     mEmployeeAddress1 = ""
                     mEmployeeAddress2 = ""
@@ -529,6 +540,7 @@ Public Class EmployeeAssignmentsToObject
     ''' </summary>
     Public Function Save(ByVal RefID As Integer, ByRef eMsg As String) As Boolean
         Dim tmpMsg As String = ""
+        Dim tmpOK As Boolean = True
         Dim tmpSQL As String = ""
 
         ' Each role is saved in its own Try block, so an exception on one role does not stop the
@@ -539,7 +551,10 @@ Public Class EmployeeAssignmentsToObject
             ' with the enumeration. The record ID comes from the RefID parameter rather than the
             ' element, while the reference type comes from the element.
             tmpSQL = "EXEC SaveEmployeeAssignment 0, " & iNull(mManager.RefType, 1, True) & ", " & iNull(RefID, 1, True) & ", " & iNull(mManager.ID, 1, True) & ", " & iNull(mManager.EmployeeID, 1, True) & ", " & iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
-            DT.SelectScalarInteger(tmpSQL, mManager.ID, eMsg)
+            If Not DT.SelectScalarInteger(tmpSQL, mManager.ID, eMsg) OrElse eMsg <> "" Then
+                tmpOK = False
+                tmpMsg &= IIf(tmpMsg = "" OrElse eMsg = "", "", vbCrLf) & eMsg
+            End If
         Catch ex As Exception
             If tmpMsg = "" Then
                 tmpMsg = ex.Message
@@ -551,7 +566,10 @@ Public Class EmployeeAssignmentsToObject
         Try
             eMsg = ""
             tmpSQL = "EXEC SaveEmployeeAssignment 1, " & iNull(mManagerAssistant.RefType, 1, True) & ", " & iNull(RefID, 1, True) & ", " & iNull(mManagerAssistant.ID, 1, True) & ", " & iNull(mManagerAssistant.EmployeeID, 1, True) & ", " & iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
-            DT.SelectScalarInteger(tmpSQL, mManagerAssistant.ID, eMsg)
+            If Not DT.SelectScalarInteger(tmpSQL, mManagerAssistant.ID, eMsg) OrElse eMsg <> "" Then
+                tmpOK = False
+                tmpMsg &= IIf(tmpMsg = "" OrElse eMsg = "", "", vbCrLf) & eMsg
+            End If
         Catch ex As Exception
             If tmpMsg = "" Then
                 tmpMsg = ex.Message
@@ -563,7 +581,10 @@ Public Class EmployeeAssignmentsToObject
         Try
             eMsg = ""
             tmpSQL = "EXEC SaveEmployeeAssignment 2, " & iNull(mARContact.RefType, 1, True) & ", " & iNull(RefID, 1, True) & ", " & iNull(mARContact.ID, 1, True) & ", " & iNull(mARContact.EmployeeID, 1, True) & ", " & iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
-            DT.SelectScalarInteger(tmpSQL, mARContact.ID, eMsg)
+            If Not DT.SelectScalarInteger(tmpSQL, mARContact.ID, eMsg) OrElse eMsg <> "" Then
+                tmpOK = False
+                tmpMsg &= IIf(tmpMsg = "" OrElse eMsg = "", "", vbCrLf) & eMsg
+            End If
         Catch ex As Exception
             If tmpMsg = "" Then
                 tmpMsg = ex.Message
@@ -575,7 +596,10 @@ Public Class EmployeeAssignmentsToObject
         Try
             eMsg = ""
             tmpSQL = "EXEC SaveEmployeeAssignment 3, " & iNull(mAPContact.RefType, 1, True) & ", " & iNull(RefID, 1, True) & ", " & iNull(mAPContact.ID, 1, True) & ", " & iNull(mAPContact.EmployeeID, 1, True) & ", " & iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
-            DT.SelectScalarInteger(tmpSQL, mAPContact.ID, eMsg)
+            If Not DT.SelectScalarInteger(tmpSQL, mAPContact.ID, eMsg) OrElse eMsg <> "" Then
+                tmpOK = False
+                tmpMsg &= IIf(tmpMsg = "" OrElse eMsg = "", "", vbCrLf) & eMsg
+            End If
         Catch ex As Exception
             If tmpMsg = "" Then
                 tmpMsg = ex.Message
@@ -587,7 +611,10 @@ Public Class EmployeeAssignmentsToObject
         Try
             eMsg = ""
             tmpSQL = "EXEC SaveEmployeeAssignment 4, " & iNull(mDelinquencyContact.RefType, 1, True) & ", " & iNull(RefID, 1, True) & ", " & iNull(mDelinquencyContact.ID, 1, True) & ", " & iNull(mDelinquencyContact.EmployeeID, 1, True) & ", " & iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
-            DT.SelectScalarInteger(tmpSQL, mDelinquencyContact.ID, eMsg)
+            If Not DT.SelectScalarInteger(tmpSQL, mDelinquencyContact.ID, eMsg) OrElse eMsg <> "" Then
+                tmpOK = False
+                tmpMsg &= IIf(tmpMsg = "" OrElse eMsg = "", "", vbCrLf) & eMsg
+            End If
         Catch ex As Exception
             If tmpMsg = "" Then
                 tmpMsg = ex.Message
@@ -599,7 +626,10 @@ Public Class EmployeeAssignmentsToObject
         Try
             eMsg = ""
             tmpSQL = "EXEC SaveEmployeeAssignment 5, " & iNull(mArchitecturalContact.RefType, 1, True) & ", " & iNull(RefID, 1, True) & ", " & iNull(mArchitecturalContact.ID, 1, True) & ", " & iNull(mArchitecturalContact.EmployeeID, 1, True) & ", " & iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
-            DT.SelectScalarInteger(tmpSQL, mArchitecturalContact.ID, eMsg)
+            If Not DT.SelectScalarInteger(tmpSQL, mArchitecturalContact.ID, eMsg) OrElse eMsg <> "" Then
+                tmpOK = False
+                tmpMsg &= IIf(tmpMsg = "" OrElse eMsg = "", "", vbCrLf) & eMsg
+            End If
         Catch ex As Exception
             If tmpMsg = "" Then
                 tmpMsg = ex.Message
@@ -611,7 +641,10 @@ Public Class EmployeeAssignmentsToObject
         Try
             eMsg = ""
             tmpSQL = "EXEC SaveEmployeeAssignment 6, " & iNull(mInspector.RefType, 1, True) & ", " & iNull(RefID, 1, True) & ", " & iNull(mInspector.ID, 1, True) & ", " & iNull(mInspector.EmployeeID, 1, True) & ", " & iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
-            DT.SelectScalarInteger(tmpSQL, mInspector.ID, eMsg)
+            If Not DT.SelectScalarInteger(tmpSQL, mInspector.ID, eMsg) OrElse eMsg <> "" Then
+                tmpOK = False
+                tmpMsg &= IIf(tmpMsg = "" OrElse eMsg = "", "", vbCrLf) & eMsg
+            End If
         Catch ex As Exception
             If tmpMsg = "" Then
                 tmpMsg = ex.Message
@@ -620,12 +653,12 @@ Public Class EmployeeAssignmentsToObject
             End If
         End Try
 
-        ' Only exception messages gathered in tmpMsg reach the caller, because any text a call
-        ' wrote into eMsg is replaced here. The result is True exactly when none of the seven
-        ' calls threw.
+        ' Messages reported by the calls and exception messages are gathered in tmpMsg and reach
+        ' the caller here. The result is True exactly when none of the seven calls threw or
+        ' reported a failure.
         eMsg = tmpMsg
 
-        Return eMsg = ""
+        Return tmpOK AndAlso eMsg = ""
 
     End Function
 
