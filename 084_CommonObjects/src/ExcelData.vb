@@ -377,7 +377,7 @@ SkipAdd:
                 End If
 
                 'Initialize the File and Stream Reader variables.
-                Using fs As FileStream = New FileStream(mFilePath, FileMode.Open)
+                Using fs As FileStream = New FileStream(mFilePath, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
                     Using sw As StreamReader = New StreamReader(fs)
 
                         'Create a new table with one string column holding each line of the file.
