@@ -78,13 +78,13 @@ Public Class FactSheetItem
             Try
                 Select Case mDataFormatType
                     Case DataFormatTypes.Boolean
-                        If mValue = "" Then
+                        If CStr(mValue) = "" Then
                             Value = ""
                             Exit Property
                         End If
                         ' Text that already reads "Yes" or "No" passes through. Anything else is
                         ' judged by bNull, so a true-like value shows "Yes".
-                        If mValue = "Yes" Or mValue = "No" Then
+                        If CStr(mValue) = "Yes" Or CStr(mValue) = "No" Then
                             Value = mValue
                             Exit Property
                         End If
@@ -423,7 +423,7 @@ Public Class FactSheetItem
             End Select
         End If
     End Sub
-    Public Function Save(ByVal eMsg As String) As Boolean
+    Public Function Save(ByRef eMsg As String) As Boolean
         Dim sSql As String = ""
         ' An ID of 0 marks an item not yet saved, so it is inserted. Any other ID updates the
         ' existing row.
@@ -453,7 +453,7 @@ Public Class FactSheetItem
             Save = DT.Update(sSql, eMsg)
         End If
     End Function
-    Public Function Delete(ByVal eMsg As String) As Boolean
+    Public Function Delete(ByRef eMsg As String) As Boolean
         Dim sSql As String = ""
         ' The row is marked deleted and moved to order -1 first, so the shift below, which skips
         ' deleted rows, cannot move it.
