@@ -145,7 +145,12 @@ Public Class FamilyMemberXXX
         If Globals.DT.DownloadObject(b, "FamilyMembers", "FamilyMemberID", "Photo", mFamilyMemberID, eMsg) Then
             Dim ms As New MemoryStream()
             ms.Write(b, 0, b.Length)
-            If b.Length > 1 Then mPhoto = Bitmap.FromStream(ms)
+            ms.Position = 0
+            If b.Length > 1 Then
+                Using img As Image = Bitmap.FromStream(ms)
+                    mPhoto = New Bitmap(img)
+                End Using
+            End If
             ms.Close()
             ms.Dispose()
             ms = Nothing
@@ -168,17 +173,18 @@ Public Class FamilyMemberXXX
         If mPhoto IsNot Nothing Then
             Dim bmp As New Bitmap(mPhoto)
             bmp.Save(ms, System.Drawing.Imaging.ImageFormat.Jpeg)
+            bmp.Dispose()
             imgByteArray = ms.ToArray()
         Else
             ' A one-element array marks "no photo"; LoadPhoto skips anything of length 1 or less.
             ReDim imgByteArray(0)
         End If
-        Globals.DT.UploadObject(imgByteArray, "FamilyMembers", "FamilyMemberID", "Photo", mFamilyMemberID, eMsg)
+        Dim uploaded As Boolean = Globals.DT.UploadObject(imgByteArray, "FamilyMembers", "FamilyMemberID", "Photo", mFamilyMemberID, eMsg)
         ms.Close()
         ms.Dispose()
         ms = Nothing
 
-        Return True
+        Return uploaded
     End Function
 
     ''' <summary>
