@@ -173,6 +173,7 @@ Public Class Form1096
                         g.DrawString("N", checkboxFont, Brushes.Black, necCheckboxX, Box6CheckboxY)
                 End Select
             End Using
+            g.Dispose()
         End If
     End Sub
 
