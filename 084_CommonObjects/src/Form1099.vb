@@ -187,6 +187,7 @@ Public Class Form1099
                 End If
                 TextSize.Width = TextSize.Width + 4
                 g.DrawString(stateText, stateFont, Drawing.Brushes.Black, New Rectangle(If(isNec, 1590, 1690), If(isNec, 920, 1430), TextSize.Width, TextSize.Height))
+                If stateFont IsNot m1099Font Then stateFont.Dispose()
             End If
 
             If mSTinc1 > 0 Then
@@ -210,6 +211,7 @@ Public Class Form1099
                 End If
                 TextSize.Width = TextSize.Width + 4
                 g.DrawString(stateText, stateFont, Drawing.Brushes.Black, New Rectangle(If(isNec, 1520, 1690), If(isNec, 970, 1480), TextSize.Width, TextSize.Height))
+                If stateFont IsNot m1099Font Then stateFont.Dispose()
             End If
 
             If mSTinc2 > 0 Then
@@ -260,6 +262,7 @@ Public Class Form1099
                 Case AlmeVo.Enums.Ten99Types.Rents
                     g.DrawString(FormatNumber(mCompensationAmount, 2).ToString, m1099Font, Drawing.Brushes.Black, New Rectangle(1300, 260, TextSize.Width, TextSize.Height))
             End Select
+            g.Dispose()
         End If
     End Sub
 
@@ -997,7 +1000,7 @@ Public Class Form1099
             Return mFATCAFilingRequirement
         End Get
         Set(ByVal Value As Boolean?)
-            mFATCAFilingRequirement = Value
+            mFATCAFilingRequirement = Value.GetValueOrDefault()
         End Set
     End Property
     ' CDSC-175
