@@ -13,10 +13,13 @@
 			If IO.File.Exists(tPath) Then
 				Dim fs As New System.IO.FileStream(tPath, IO.FileMode.Open)
 				Dim bin As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
-				fSettings = bin.Deserialize(fs)
-				fs.Flush()
-				fs.Close()
-				fs.Dispose()
+				Try
+					fSettings = bin.Deserialize(fs)
+					fs.Flush()
+				Finally
+					fs.Close()
+					fs.Dispose()
+				End Try
 				fs = Nothing
 			End If
 		Catch ex As Exception
@@ -35,10 +38,13 @@
 		' Create overwrites any earlier file, and errors are not caught here.
 		Dim fs As New System.IO.FileStream(tPath, IO.FileMode.Create)
 		Dim bin As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
-		bin.Serialize(fs, fSettings)
-		fs.Flush()
-		fs.Close()
-		fs.Dispose()
+		Try
+			bin.Serialize(fs, fSettings)
+			fs.Flush()
+		Finally
+			fs.Close()
+			fs.Dispose()
+		End Try
 		fs = Nothing
 	End Sub
 
