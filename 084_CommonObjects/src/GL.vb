@@ -442,9 +442,11 @@ Public Class GLSearchSettings
 
 			' The whole object is deserialized, but only ColumnList and UseClientCode are copied,
 			' so the owner and path come from the constructor.
-			tSettings = DirectCast(bin.Deserialize(fs), GLSearchSettings)
-
-			fs.Close()
+			Try
+				tSettings = DirectCast(bin.Deserialize(fs), GLSearchSettings)
+			Finally
+				fs.Close()
+			End Try
 
 			If Not tSettings Is Nothing Then
 				With tSettings
