@@ -73,11 +73,11 @@ Public Class GPSSettingsX
             M = Int((value - D * 3600) / 60)
             Dim Ms As String
             Ms = M & "'"
-            Dim Split() As String = Format((value - D * 3600 - M * 60), "00.0000").ToString.Split(".")
+            Dim Split() As String = Format((value - D * 3600 - M * 60), "00.0000").ToString.Split(New String() {Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator}, StringSplitOptions.None)
             Dim Secs As String
             ' The hemisphere letter always comes from CalPoint1, so every result carries the
             ' calibration point's hemisphere.
-            Secs = IIf(Split(0).Length = 0, "00", IIf(Split(0).Length = 1, "0", "")) & Split(0) & "." & Split(1) & IIf(Split(1).Length = 0, "0000", IIf(Split(1).Length = 1, "000", IIf(Split(1).Length = 2, "00", IIf(Split(1).Length = 3, "0", "")))) & Chr(34) & mCalPoint1.Latitude.Substring(mCalPoint1.Latitude.Length - 1)
+            Secs = IIf(Split(0).Length = 0, "00", IIf(Split(0).Length = 1, "0", "")) & Split(0) & Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Split(1) & IIf(Split(1).Length = 0, "0000", IIf(Split(1).Length = 1, "000", IIf(Split(1).Length = 2, "00", IIf(Split(1).Length = 3, "0", "")))) & Chr(34) & mCalPoint1.Latitude.Substring(mCalPoint1.Latitude.Length - 1)
             Return Ds & Ms & Secs
         Catch ex As Exception
             Return ""
@@ -118,7 +118,7 @@ Public Class GPSSettingsX
         End Try
     End Function
     Public Sub AdjustVariables()
-        If mIsCalibrated And Math.Sqrt((dX ^ 2) + (dY ^ 2)) <> 0.0 Then
+        If mIsCalibrated AndAlso Math.Sqrt(((mCalPoint2.X - mCalPoint1.X) ^ 2) + ((mCalPoint2.Y - mCalPoint1.Y) ^ 2)) <> 0.0 Then
             ' Averages both latitudes in seconds. 324000 s is 90° and 648000 s is 180°, giving
             ' (90° - mean latitude) / 90°. For example, a mean latitude of 45° gives 0.5, and 0°
             ' gives 1.
