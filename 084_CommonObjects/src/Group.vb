@@ -1007,6 +1007,7 @@ Public Class Group
             ' download still runs.
             If System.IO.File.Exists(strPathBase) Then
                 Try
+                    If mPlatImage IsNot Nothing Then mPlatImage.Dispose()
                     mPlatImage = Nothing
                     System.IO.File.Delete(strPathBase)
                 Catch ex As Exception
@@ -1103,9 +1104,11 @@ Public Class Group
         DT.SelectFill(sSQL, "ON", DS, erMsg)
         ' Notes are cleared after the query runs, so the list always reflects the last result.
         mNotes.Clear()
-        For Each DR As DataRow In DS.Tables("ON").Rows
-            mNotes.Add(New CommonClasses.Note(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr), DR))
-        Next
+        If DS.Tables("ON") IsNot Nothing Then
+            For Each DR As DataRow In DS.Tables("ON").Rows
+                mNotes.Add(New CommonClasses.Note(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr), DR))
+            Next
+        End If
     End Sub
 
     Public Sub LoadAssignedUsers()
@@ -1115,23 +1118,27 @@ Public Class Group
         sSQL = "EXEC LoadGroupAssignedUsers " & iNull(mID, 1) & ", " & iNull(mClientID, 1)
         DT.SelectFill(sSQL, "ON", DS, erMsg)
         mAssignedUsers.Clear()
-        For Each DR As DataRow In DS.Tables("ON").Rows
-            Dim li As New ListItem
-            li.Text = sNull(DR("FullUserName"))
-            li.Value = iNull(DR("EmployeeID"))
-            mAssignedUsers.Add(li)
-        Next
+        If DS.Tables("ON") IsNot Nothing Then
+            For Each DR As DataRow In DS.Tables("ON").Rows
+                Dim li As New ListItem
+                li.Text = sNull(DR("FullUserName"))
+                li.Value = iNull(DR("EmployeeID"))
+                mAssignedUsers.Add(li)
+            Next
+        End If
         'and now SubAssignedUsers
         DS = New DataSet
         sSQL = "EXEC LoadSubGroupAssignedUsers " & iNull(mID, 1)
         DT.SelectFill(sSQL, "ON", DS, erMsg)
         mSubAssignedUsers.Clear()
-        For Each DR As DataRow In DS.Tables("ON").Rows
-            Dim li As New ListItem
-            li.Text = sNull(DR("FullUserName"))
-            li.Value = iNull(DR("EmployeeID"))
-            mSubAssignedUsers.Add(li)
-        Next
+        If DS.Tables("ON") IsNot Nothing Then
+            For Each DR As DataRow In DS.Tables("ON").Rows
+                Dim li As New ListItem
+                li.Text = sNull(DR("FullUserName"))
+                li.Value = iNull(DR("EmployeeID"))
+                mSubAssignedUsers.Add(li)
+            Next
+        End If
     End Sub
 
     ''' <summary>
@@ -1260,6 +1267,7 @@ Public Class Group
     ''' </summary>
     Public Overrides Function LoadFull(Optional ByRef erMsg As String = "") As Boolean
         IsFullyLoaded = True
+        Return True
     End Function
 
 #End Region
