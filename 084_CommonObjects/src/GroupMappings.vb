@@ -58,8 +58,9 @@ Public Class GroupMappings
 	''' the binder, returns Nothing.
 	''' </summary>
 	Public Function Deserialize(ByVal path As String) As GroupMappings
+		Dim objStr As FileStream = Nothing
 		Try
-			Dim objStr As New FileStream(path, FileMode.Open, FileAccess.Read)
+			objStr = New FileStream(path, FileMode.Open, FileAccess.Read)
 			Dim formatter As New BinaryFormatter
 			formatter.Binder = New GroupMappingsBinder()
 			Dim mappings As GroupMappings = DirectCast(formatter.Deserialize(objStr), GroupMappings)
@@ -73,8 +74,10 @@ Public Class GroupMappings
 			Next
 			Return mappings
 		Catch ex As IOException
+			If objStr IsNot Nothing Then objStr.Close()
 			Return Nothing
 		Catch ex As Exception
+			If objStr IsNot Nothing Then objStr.Close()
 			Return Nothing
 		End Try
 	End Function
