@@ -64,12 +64,15 @@ Public Class GroupUnitListSettings
 
         If File.Exists(gmUserSettingsPath & "\groupunitsettings.bin") Then
             DFile = New FileStream(gmUserSettingsPath & "\groupunitsettings.bin", FileMode.Open)
-            BFormatter.Binder = New SettingsBinder()
-            ' The file holds a separate collection instance, and its entries are copied into this
-            ' one.
-            gus = DirectCast(BFormatter.Deserialize(DFile), GroupUnitListSettings)
-            DFile.Flush()
-            DFile.Close()
+            Try
+                BFormatter.Binder = New SettingsBinder()
+                ' The file holds a separate collection instance, and its entries are copied into this
+                ' one.
+                gus = DirectCast(BFormatter.Deserialize(DFile), GroupUnitListSettings)
+                DFile.Flush()
+            Finally
+                DFile.Close()
+            End Try
             For Each g As GroupUnitListSetting In gus.Items
                 Call Items.Add(g)
             Next
@@ -84,8 +87,11 @@ Public Class GroupUnitListSettings
         ' saved each time.
         Dim DFile As New FileStream(gmUserSettingsPath & "\groupunitsettings.bin", FileMode.Create)
         Dim BFormatter As New BinaryFormatter
-        BFormatter.Serialize(DFile, Me)
-        DFile.Close()
+        Try
+            BFormatter.Serialize(DFile, Me)
+        Finally
+            DFile.Close()
+        End Try
 
 
     End Sub
