@@ -156,6 +156,7 @@ Public Class HeaderLogoXXX
             Else
                 Dim ms As New MemoryStream()
                 ms.Write(mLogo, 0, mLogo.Length)
+                ms.Position = 0
                 Return New System.Drawing.Bitmap(ms)
             End If
         End Get
@@ -306,7 +307,9 @@ Public Class HeaderLogoXXX
             ms.Position = 0
             ' Copying into a new Bitmap gives an image that no longer needs the stream, so the
             ' stream can be closed below.
-            Dim bmap As New Bitmap(Image.FromStream(ms))
+            Dim img As Image = Image.FromStream(ms)
+            Dim bmap As New Bitmap(img)
+            img.Dispose()
 
             '...set default format
             Dim format As System.Drawing.Imaging.ImageFormat = System.Drawing.Imaging.ImageFormat.Jpeg
@@ -325,6 +328,8 @@ Public Class HeaderLogoXXX
 
             '...write to the defined path
             map.Save(tmpPath, format)
+            map.Dispose()
+            bmap.Dispose()
             ' FilePath now points at the file actually written, which may be a numbered
             ' alternative.
             mFilePath = tmpPath
