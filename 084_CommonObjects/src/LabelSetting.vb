@@ -331,10 +331,10 @@
         Dim Result As String = ""
         Dim Format As String = mFormat
         ' Works on a copy, so mFormat is never changed.
-        While Format.Contains("[") And Format.Contains("]")
+        While Format.IndexOf("[") >= 0 AndAlso Format.IndexOf("]", Format.IndexOf("[")) >= 0
             Dim element As String
-            ' Takes the text from the first "[" through the first "]".
-            element = Format.Substring(Format.IndexOf("["), Format.IndexOf("]") - Format.IndexOf("[") + 1)
+            ' Takes the text from the first "[" through the next "]" after it.
+            element = Format.Substring(Format.IndexOf("["), Format.IndexOf("]", Format.IndexOf("[")) - Format.IndexOf("[") + 1)
             ' Replace removes every copy of the field, so a field used twice in the template is
             ' listed once and the loop always shrinks the string.
             Format = Format.Replace(element, "")
@@ -363,9 +363,9 @@
     Public Function GetFormatHeader() As String
         Dim DataLine As String = ""
         Dim Format As String = mFormat
-        While Format.Contains("[") And Format.Contains("]")
+        While Format.IndexOf("[") >= 0 AndAlso Format.IndexOf("]", Format.IndexOf("[")) >= 0
             Dim element As String
-            element = Format.Substring(Format.IndexOf("["), Format.IndexOf("]") - Format.IndexOf("[") + 1)
+            element = Format.Substring(Format.IndexOf("["), Format.IndexOf("]", Format.IndexOf("[")) - Format.IndexOf("[") + 1)
             Format = Format.Replace(element, "")
             If DataLine = "" Then
                 DataLine = element
