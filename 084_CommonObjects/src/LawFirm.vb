@@ -58,11 +58,13 @@ Public Class LawFirm
             Dim mt As New FirmMatterType(dr)
             sql = "EXEC SaveiColligoMatterType " & xNullFunctions.iNull(mt.iColligoMatterID, 1, True) & ", " & xNullFunctions.sNull(mt.MatterType, 1, True) & ", " & xNullFunctions.iNull(mt.FirmID, 1, True)
             Globals.DT.Insert(sql, eMsg)
+            If eMsg <> "" Then Throw New ApplicationException(eMsg)
             ' The ID is looked up only when the row did not carry one. The save above runs first,
             ' so the lookup by firm and matter type can find the row.
             If mt.CaliberMatterID = 0 Then
                 sql = "SELECT ID FROM iColligoMatterTypes WHERE FirmID = " & xNullFunctions.iNull(mt.FirmID, 1, True) & " AND MatterTypeID = " & xNullFunctions.iNull(mt.iColligoMatterID, 1, True)
                 Globals.DT.SelectScalarInteger(sql, mt.CaliberMatterID, eMsg)
+                If eMsg <> "" OrElse mt.CaliberMatterID = 0 Then Throw New ApplicationException(If(eMsg <> "", eMsg, "No ID found for matter type " & mt.MatterType))
             End If
 
             mMatterTypes.Add(mt)
