@@ -280,7 +280,7 @@ Partial Public Class LockboxRecord
         mBatchID = xNullFunctions.iNull(dr("BatchID"), 0, True)
         mBankBatchID = xNullFunctions.iNull(dr("BankBatchID"), 0, True)
         ' The database column ParentID holds the lockbox ID.
-        mLockboxID = xNullFunctions.iNull(dr("ParentID"), 0, True)
+        mLockboxID = xNullFunctions.lNull(dr("ParentID"), 0, True, Nothing)
         mUnitAccountID = xNullFunctions.iNull(dr("UnitAccountID"), 0, True)
         mItemAmount = xNullFunctions.decNull(dr("ItemAmount"), 0, True, Nothing)
         mPostingDate = xNullFunctions.dNull(dr("PostingDate"), 0, True)
@@ -335,7 +335,7 @@ Partial Public Class LockboxRecord
         mRecordID = 0
         mBatchID = 0
         mBankBatchID = bankBatchID
-        mLockboxID = xNullFunctions.iNull(ad.ParentID, 0, True)
+        mLockboxID = xNullFunctions.lNull(ad.ParentID, 0, True, Nothing)
         mUnitAccountID = 0
         mItemAmount = xNullFunctions.decNull(ad.ItemAmount, 0, True, Nothing)
         mPostingDate = xNullFunctions.dNull(ad.ProcessedDate, 0, True)
