@@ -27,7 +27,7 @@ Public Class MailMatrixDefaultByType
     End Sub
 
     ''' <summary>
-    ''' Flags that are already True stay True, because ReadBitMask never clears them. Changed is
+    ''' The flags are rebuilt from the row's mask. Changed is
     ''' left as it was.
     ''' </summary>
     Public Sub Populate(dr As DataRow)
@@ -95,8 +95,8 @@ Public Class MailMatrixDefaultByType
             bChanged = True
             mDefaultBitMask = Value
             ' Decodes the value immediately, so reading the property back gives the remainder.
-            ' Setting 3 turns both flags on and then returns 1. Setting 0 leaves existing
-            ' flags unchanged.
+            ' Setting 3 turns both flags on and then returns 1. Setting 0 turns both
+            ' flags off.
             ReadBitMask()
         End Set
     End Property
@@ -134,6 +134,8 @@ Public Class MailMatrixDefaultByType
     Private Sub ReadBitMask()
 
 
+        mEmailDefault = False
+        mMailDefault = False
         If mDefaultBitMask >= 4 Then
             mDefaultBitMask -= 4
         End If
