@@ -82,6 +82,8 @@ Public Class MailingMatrixDefault
         Set(ByVal Value As Integer)
             bChanged = True
             mDefaultBitMask = Value
+            mMailDefault = (Value And 1) = 1
+            mEmailDefault = (Value And 2) = 2
         End Set
     End Property
 
@@ -92,6 +94,8 @@ Public Class MailingMatrixDefault
         Set(ByVal Value As Integer)
             bChanged = True
             mEnabledBitMask = Value
+            mMailEnabled = (Value And 1) = 1
+            mEmailEnabled = (Value And 2) = 2
         End Set
     End Property
 
