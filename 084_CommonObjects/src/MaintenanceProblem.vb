@@ -180,6 +180,7 @@ Public Class MaintenanceProblem
                 .ClientID = mClientID
                 .GroupID = mGroupID
                 .RefType = mRefType
+                .RefID = mRefID
                 .Description = mDescription
                 .LocX = mLocX
                 .LocY = mLocY
@@ -202,14 +203,14 @@ Public Class MaintenanceProblem
                 .WorkOrderNumber = mWorkOrderNumber
                 .DeadlineDate = mDeadlineDate
                 .Source = mSource
-                ' The Notes getter on the new object runs here, while its ProblemID already equals
-                ' this order's.
+                ' Notes go straight into the new object's field, so its Notes getter never loads
+                ' this order's notes from the database.
                 For Each p As Note In mNotes
                     Dim n As Note = p.Copy()
                     ' Copied children are marked Created, so Save treats the notes as new rows
                     ' rather than as edits of the originals.
                     n.State = ObjectStates.New
-                    .Notes.Add(n)
+                    .mNotes.Add(n)
                 Next
                 For Each p As PicRec In mPictures
                     Dim r As PicRec = p.Copy
