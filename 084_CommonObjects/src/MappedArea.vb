@@ -120,9 +120,12 @@ Public Class MappedArea
 	''' </summary>
 	Public Sub UpdateRegion(Optional bIgnoreChange As Boolean = False)
 		If mPoly.Length > 2 Then
-			Dim pth As New GraphicsPath
-			pth.AddPolygon(mPoly)
-			mReg = New Region(pth)
+			Using pth As New GraphicsPath
+				pth.AddPolygon(mPoly)
+				Dim oldReg As Region = mReg
+				mReg = New Region(pth)
+				If oldReg IsNot Nothing Then oldReg.Dispose()
+			End Using
 			If Not bIgnoreChange Then
 				mState = Enums.ObjectStates.Modified
 			End If
