@@ -160,9 +160,10 @@ Public Class Material
         ' DeleteObject takes the object type, the material ID and the current user's RefID, in
         ' that order.
         mSQL = "EXEC DeleteObject " & xNullFunctions.iNull(ObjectTypes.Material, 1) & ", " & xNullFunctions.iNull(mMaterialID, 1) & ", " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1)
+        eMsg = ""
         DT.ExecuteSQL(mSQL, eMsg, Nothing)
 
-        Return True
+        Return String.IsNullOrEmpty(eMsg)
 
     End Function
 
