@@ -203,7 +203,7 @@ Public Class Matter
         mLastActionDate = xNullFunctions.dNull(dr.Item("LastActionDate"), 0, True)
         mNextAction = xNullFunctions.sNull(dr.Item("NextAction"), 0, True)
         mNextActionDate = xNullFunctions.dNull(dr.Item("NextActionDate"), 0, True)
-        mMatterTypeID = xNullFunctions.iNull(dr.Item("MatterType"), 0, True)
+        mMatterTypeID = xNullFunctions.iNull(dr.Item("MatterTypeID"), 0, True)
         mMatterType = xNullFunctions.sNull(dr.Item("MatterType"), 0, True)
         mTitle = xNullFunctions.sNull(dr.Item("Title"), 0, True)
         mLongDescription = xNullFunctions.sNull(dr.Item("LongDescription"), 0, True)
@@ -264,7 +264,7 @@ Public Class Matter
                 "SET IsDeleted = 1, " &
                 "LastModified = GETDATE(), " &
                 "ModifiedBy = ? " &
-                "WHERE mID = ?"
+                "WHERE ID = ?"
         ' The values fill the ? placeholders in order, so ModifiedBy must be added before the ID.
         prms.Add(BuildParam.BuildParam(OleDbType.Integer, xNullFunctions.iNull(gUsr.RefID, 1, True), "@ModifiedBy", ParameterDirection.Input, 0))
         prms.Add(BuildParam.BuildParam(OleDbType.Integer, xNullFunctions.iNull(mID, 1, True), "@ID", ParameterDirection.Input, 0))
