@@ -20,6 +20,7 @@ Public Class MgmtCo
     Private mPhone As String = ""
     Private mFax As String = ""
     Private mLogo As Bitmap
+    Private mLogoSet As Boolean = False
 
     ' Statment settings.
     Private mStatementCombineTAccts As Boolean
@@ -365,6 +366,7 @@ Public Class MgmtCo
         End Get
         Set(ByVal Value As Bitmap)
             mLogo = Value
+            mLogoSet = True
         End Set
     End Property
 
@@ -838,8 +840,8 @@ Public Class MgmtCo
                 mAccountNumberSetting = iNull(r("AccountNumberSetting"))
                 If r.Table.Columns.Contains("ACHStatementNote") Then mAchStatementNote = sNull(r("ACHStatementNote"))
                 If r.Table.Columns.Contains("StatementNote") Then mStatementNote = sNull(r("StatementNote"))
-                If r.Table.Columns.Contains("UseDelimiter") Then mUseDelimiter = bNull(r("AccountNumberUseDelimiter"))
-                If r.Table.Columns.Contains("UseSuffix") Then mUseSuffix = bNull(r("AccountNumberUseSuffix"))
+                If r.Table.Columns.Contains("AccountNumberUseDelimiter") Then mUseDelimiter = bNull(r("AccountNumberUseDelimiter"))
+                If r.Table.Columns.Contains("AccountNumberUseSuffix") Then mUseSuffix = bNull(r("AccountNumberUseSuffix"))
                 If r.Table.Columns.Contains("MaintenanceCompany") Then mMaintenanceCompany = bNull(r("MaintenanceCompany"))
                 If r.Table.Columns.Contains("DefaultSalesTaxOnLabor") Then mDefaultSalesTaxOnLabor = bNull(r("DefaultSalesTaxOnLabor"))
                 If r.Table.Columns.Contains("SalesTaxCode") Then mSalesTaxCode = sNull(r("SalesTaxCode"))
@@ -947,7 +949,7 @@ Public Class MgmtCo
                     Dim settingName = row("SettingName").ToString().ToLower()
                     Select Case settingName
                         Case useCaliberWeb2SettingName.ToLower()
-                            Dim useCaliberWeb2Value As Boolean = bNull(row("Value"))
+                            UseCaliberWeb2 = bNull(row("Value"))
                         Case useResaleDocsSettingName.ToLower()
                             Dim useResaleDocsValue As Boolean = bNull(row("Value"))
                         Case turnBackOnImportInvoicesSettingName.ToLower()
@@ -981,22 +983,21 @@ Public Class MgmtCo
         End If
 
         SQL = ""
-        ' mLogo is filled only when Logo is read or set, so saving an instance whose Logo was
-        ' never touched takes this Else branch and writes NULL into LogoBLOB.
+        ' mLogo is filled only when Logo is read or set. LogoBLOB is written as NULL only when
+        ' Logo was set to Nothing, so saving an instance whose Logo was never touched leaves it.
         If Not mLogo Is Nothing Then
 
             Dim img As Byte() = Nothing
-            Dim ms As New MemoryStream
-            ' The logo is always stored as JPEG, a lossy format with no transparency. Each save
-            ' re-encodes the image and drops any alpha channel.
-            Dim bm As New Bitmap(mLogo)
-
-            bm.Save(ms, ImageFormat.Jpeg)
-            img = ms.ToArray
-            DT.UploadObject(img, "MgmtCoSettings", "MgmtCoID", "LogoBLOB", mMgmtCoID, eMsg)
-            ms.Close()
-            ms.Dispose()
-        Else
+            Using ms As New MemoryStream
+                ' The logo is always stored as JPEG, a lossy format with no transparency. Each save
+                ' re-encodes the image and drops any alpha channel.
+                Using bm As New Bitmap(mLogo)
+                    bm.Save(ms, ImageFormat.Jpeg)
+                End Using
+                img = ms.ToArray
+                DT.UploadObject(img, "MgmtCoSettings", "MgmtCoID", "LogoBLOB", mMgmtCoID, eMsg)
+            End Using
+        ElseIf mLogoSet Then
             SQL = "UPDATE MgmtCoSettings SET LogoBLOB = NULL WHERE MgmtCoID = " & iNull(mMgmtCoID, 1)
             DT.ExecuteSQL(SQL, eMsg)
         End If
@@ -1180,7 +1181,9 @@ Public Class MgmtCo
             'load this into the logo image
             Dim ms As New MemoryStream(b)
 
-            mLogo = New Bitmap(ms)
+            Using bmTemp As New Bitmap(ms)
+                mLogo = New Bitmap(bmTemp)
+            End Using
             ms.Close()
             ms.Dispose()
 
