@@ -18,6 +18,7 @@ Public Class MiniGlobals
     Public gUnitNamePlural As String = "Units"
     Dim mDT As CaliberData.Data
     Public pfc As New PrivateFontCollection()
+    Private fontBuffers As New System.Collections.Generic.List(Of IntPtr)
     ''' <summary>
     ''' Ends with a backslash, so file names can be appended directly, e.g. "...\Caliber\" &amp;
     ''' "layout.xml".
@@ -65,7 +66,7 @@ Public Class MiniGlobals
         Get
             Try
                 Dim UserItemsPath As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData)
-                If UserItemsPath IsNot Nothing AndAlso UserItemsPath = "" Then
+                If UserItemsPath Is Nothing OrElse UserItemsPath = "" OrElse Not System.IO.Directory.Exists(UserItemsPath) Then
                     If UserItemsPath <> "" Then
                         Dim ErrorText As String = ""
                         If Not DT.InsertError(Classes.Enums.ErrorLogTypes.Debug, "Returned Path for Environment.SpecialFolder.ApplicationData: " & System.Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData).ToString, ErrorText) Then
@@ -90,6 +91,9 @@ Public Class MiniGlobals
                     End If
 
 
+                Else
+                    If Not (IO.Directory.Exists(UserItemsPath & "\Caliber\")) Then System.IO.Directory.CreateDirectory(UserItemsPath & "\Caliber\")
+                    Return UserItemsPath & "\Caliber\"
                 End If
                 Return ""
             Catch ex As Exception
@@ -147,6 +151,7 @@ Public Class MiniGlobals
             strm = Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(namespac & "." & FontResource(i))
             Dim data As Byte() = New Byte(CInt(strm.Length)) {}
             strm.Read(data, 0, Int(CInt(strm.Length)))
+            strm.Dispose()
             Dim buffer As IntPtr = System.Runtime.InteropServices.Marshal.AllocHGlobal(System.Runtime.InteropServices.Marshal.SizeOf(GetType(Byte)) * (data.Length))
             System.Runtime.InteropServices.Marshal.Copy(data, 0, buffer, data.Length)
             pfc.AddMemoryFont(buffer, data.Length)
@@ -158,7 +163,7 @@ Public Class MiniGlobals
             Catch ex As TypeLoadException
                 ' Not logged, as no Catch in this file logs: under Mono every font load lands here, and the callers draw with pfc.
             End Try
-            System.Runtime.InteropServices.Marshal.FreeHGlobal(buffer)
+            fontBuffers.Add(buffer)
         Next
         Return pfc
     End Function
@@ -248,6 +253,13 @@ Public Class MiniGlobals
     ' IDisposable
     Protected Overridable Sub Dispose(disposing As Boolean)
         If Not Me.disposedValue Then
+            If disposing Then
+                pfc.Dispose()
+                For Each b As IntPtr In fontBuffers
+                    System.Runtime.InteropServices.Marshal.FreeHGlobal(b)
+                Next
+                fontBuffers.Clear()
+            End If
         End If
         Me.disposedValue = True
     End Sub
