@@ -416,9 +416,9 @@ Public Class MobileSettings
         ' The client ID is concatenated into the EXEC text rather than passed as a parameter.
         sql = "EXEC LoadMobileSettings " & xNullFunctions.iNull(mClientID, 1, True)
         If DT.SelectFill(sql, "Settings", ds, msg) Then
-            ' Each row overwrites every field. With several rows the last one wins. With no rows,
-            ' or if SelectFill returns False, the fields keep their current values and the message
-            ' in msg is dropped.
+            ' Each row overwrites every field. With several rows the last one wins. With no rows
+            ' the fields keep their current values. If SelectFill returns False, the message in
+            ' msg is thrown as an exception.
             For Each dr As DataRow In ds.Tables("Settings").Rows
                 mAllowPics = xNullFunctions.bNull(dr("AllowPics"), 0, True)
                 mNoPicDownload = xNullFunctions.bNull(dr("NoPicDownload"), 0, True)
@@ -465,6 +465,8 @@ Public Class MobileSettings
                 End If
 
             Next
+        Else
+            Throw New Exception(msg)
         End If
 
     End Sub
