@@ -87,6 +87,8 @@ Public Class MultiUnitOwner
             For Each dr As DataRow In dsRef.Tables("UA").Rows
                 mUnitAccounts.Add(xNullFunctions.iNull(dr.Item("UnitAccountID")))
             Next
+        Else
+            Throw New Exception(eMsg)
         End If
     End Sub
 
@@ -123,14 +125,14 @@ Public Class MultiUnitOwner
             If mMUOID <= 0 Then mMUOID = xNullFunctions.iNull(mParams(mParams.Length - 1).Value)
 
             'Delete all linked unit accounts to this MUO
-            sCmd = "DELETE FROM LinkMultiUnitOwnerToUnitAccount WHERE MUOID = " & xNullFunctions.iNull(mMUOID, 1)
-            Globals.DT.ExecuteSQL(sCmd, eMsg)
+            sCmd = "SET XACT_ABORT ON; BEGIN TRANSACTION; DELETE FROM LinkMultiUnitOwnerToUnitAccount WHERE MUOID = " & xNullFunctions.iNull(mMUOID, 1) & ";"
 
             'Add unit accounts to database
             For Each UnitAccountID As Integer In mUnitAccounts
-                sCmd = "INSERT INTO LinkMultiUnitOwnerToUnitAccount (MUOID, UnitAccountID) VALUES (" & xNullFunctions.iNull(mMUOID, 1) & ", " & xNullFunctions.iNull(UnitAccountID, 1) & ")"
-                Globals.DT.ExecuteSQL(sCmd, eMsg)
+                sCmd &= " INSERT INTO LinkMultiUnitOwnerToUnitAccount (MUOID, UnitAccountID) VALUES (" & xNullFunctions.iNull(mMUOID, 1) & ", " & xNullFunctions.iNull(UnitAccountID, 1) & ");"
             Next
+            sCmd &= " COMMIT TRANSACTION;"
+            If Not Globals.DT.ExecuteSQL(sCmd, eMsg) Then Return False
 
             Return True
 
