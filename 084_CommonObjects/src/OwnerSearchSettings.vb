@@ -87,8 +87,11 @@ Public Class OwnerSearchSettings
             formatter.Binder = New SettingsBinder()
 
             ' Deserialize the settings object
-            settings = CType(formatter.Deserialize(fs), OwnerSearchSettings)
-            fs.Close()
+            Try
+                settings = CType(formatter.Deserialize(fs), OwnerSearchSettings)
+            Finally
+                fs.Close()
+            End Try
 
             If Not settings Is Nothing Then
                 With settings
