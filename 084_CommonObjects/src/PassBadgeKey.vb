@@ -150,7 +150,10 @@ Public Class PassBadgeKey
         ' into @Type. This step must run before LoadDBParameters, which reads mType.
         If mType = 0 And mTypeName <> "" Then
             sSQL = "EXEC SavePassBadgeKeyType " & sNull(mTypeName, 1, True)
-            DT.SelectScalarInteger(sSQL, mType, eMsg)
+            If Not DT.SelectScalarInteger(sSQL, mType, eMsg) Then
+                MsgBox(eMsg, MsgBoxStyle.Exclamation, "Save Error")
+                Return False
+            End If
         End If
 
         op = LoadDBParameters()
