@@ -110,13 +110,15 @@ Public Class PaymentImage
 
 
         Else
-            m = New MemoryStream(bArr.Length - 1)
+            m = New MemoryStream(bArr.Length)
             m.Write(bArr, 0, bArr.Length)
             ' Rewind after writing, or the Bitmap constructor would start reading at the end of
             ' the stream.
             m.Position = 0
             Try
-                mImage = New Bitmap(m)
+                Using src As New Bitmap(m)
+                    mImage = New Bitmap(src)
+                End Using
                 mImage.SetResolution(res, res)
             Catch ex As Exception
                 CreateMissingCheckImage(res)
@@ -167,13 +169,21 @@ Public Class PaymentImage
         Dim pt As Point = New Point(CInt((bmp.Width - g.MeasureString(s, f, 0).Width) / 2), CInt((bmp.Height - g.MeasureString(s, f, 0).Height) / 2))
         Dim r As Rectangle = New Rectangle(pt.X, pt.Y, CInt(sz.Width), CInt(sz.Height))
 
-        g.DrawLine(New Pen(Color.Firebrick, 6), 0, 0, bmp.Width, bmp.Height)
-        g.DrawLine(New Pen(Color.Firebrick, 6), bmp.Width, 0, 0, bmp.Height)
+        Using p As New Pen(Color.Firebrick, 6)
+            g.DrawLine(p, 0, 0, bmp.Width, bmp.Height)
+            g.DrawLine(p, bmp.Width, 0, 0, bmp.Height)
+        End Using
         ' The box is filled after the lines are drawn so that it covers them; alpha 230 lets the
         ' lines show faintly behind the caption.
-        g.FillRectangle(New SolidBrush(Color.FromArgb(230, 255, 255, 255)), r)
-        g.DrawRectangle(New Pen(Color.Black, 2), r)
+        Using br As New SolidBrush(Color.FromArgb(230, 255, 255, 255))
+            g.FillRectangle(br, r)
+        End Using
+        Using pb As New Pen(Color.Black, 2)
+            g.DrawRectangle(pb, r)
+        End Using
         g.DrawString(s, f, Brushes.Black, pt)
+        f.Dispose()
+        g.Dispose()
 
         mImage = bmp
 
