@@ -227,7 +227,7 @@ Public Class PicRec
 			If mType = PicRecTypes.Picture Then
 				mFilename = "Picture" & strTempFileName & ".jpg"
 			ElseIf mType = PicRecTypes.Recording Then
-				mFilename = "Recording" & strTempFileName & ".jpg"
+				mFilename = "Recording" & strTempFileName & ".wav"
 			Else
 				If (mRefType = ReferenceTypes.Unit) Then
 					mFilename = "Unit" & strTempFileName & ".jpg"
@@ -245,7 +245,7 @@ Public Class PicRec
 			Dim tempStr As String = ""
 			If DownloadFile(tempStr) = True Then
 				SaveFile()
-				UpdatePicRecVersion(mFilename, mVersion)
+				If mBin Is Nothing Then UpdatePicRecVersion(mFilename, mVersion)
 			End If
 		End If
 
@@ -298,6 +298,7 @@ Public Class PicRec
 				' change to the row.
 				mFilename = mPath.Substring(mPath.LastIndexOf("\") + 1)
 				bmp.Save(ms, System.Drawing.Imaging.ImageFormat.Jpeg)
+				bmp.Dispose()
 				mBin = ms.ToArray()
 				ms.Close()
 				ms.Dispose()
@@ -380,8 +381,8 @@ Public Class PicRec
 			mVersion = Now
 			If mPicRecID = 0 Then
 				Dim strPath As String = gUnifiedUserSettingsPath
-				' PicRecID is still 0 here, so the name differs only by user ID and by the second
-				' of Version.
+				' PicRecID is still 0 here, so the name carries user ID, the second of Version
+				' and a unique suffix.
 				mFilename = GetUniquePicRecFilename()
 				If System.IO.File.Exists(mPath) Then
 					If Not System.IO.Directory.Exists(strPath & "PicRecs\") Then
@@ -442,7 +443,7 @@ Public Class PicRec
 		' All three values are integers, so the statement text holds only numbers. The cached file
 		' and its PicRecs.ini line are left in place.
 		strSQL = "EXEC DeleteObject " & xNullFunctions.iNull(Enums.ObjectTypes.PicRec, 1, True) & ", " & xNullFunctions.iNull(mPicRecID, 1, True) & ", " & xNullFunctions.iNull(Globals.gUsr.RefID, 1, True)
-		Globals.DT.ExecuteSQL(strSQL, eMsg, Nothing)
+		If Globals.DT.ExecuteSQL(strSQL, eMsg, Nothing) = False Then Return False
 		mState = Enums.ObjectStates.NoChange
 		Return True
 	End Function
@@ -528,7 +529,7 @@ Public Class PicRec
 		End If
 
 		' Only a Path ending in .wav keeps .wav; every other source is named .jpg.
-		Return "PicRec_" & Globals.gUsr.RefID & "_" & mPicRecID & "_" & mVersion.ToString.Replace("/", "").Replace(":", "").Replace(" ", "") & IIf(mPath.ToLower.EndsWith(".wav"), ".wav", ".jpg")
+		Return "PicRec_" & Globals.gUsr.RefID & "_" & mPicRecID & "_" & mVersion.ToString.Replace("/", "").Replace(":", "").Replace(" ", "") & "_" & Guid.NewGuid.ToString("N") & IIf(mPath.ToLower.EndsWith(".wav"), ".wav", ".jpg")
 
 	End Function
 
