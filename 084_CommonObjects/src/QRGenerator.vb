@@ -61,8 +61,9 @@ Public Class QRGenerator
         For Each validatedClient In validatedQrUrls
           For Each failedAccount In validatedClient.Accounts.Where(Function(account) account.result = "Fail")
             ' Assumes every client and account returned by validation is also in result. Otherwise
-            ' FirstOrDefault yields Nothing and this throws. defaultQrUrl is still empty here, so
-            ' failed accounts get an empty URL, not the settings default.
+            ' FirstOrDefault yields Nothing and this throws. Failed accounts get the settings default,
+            ' which is loaded on the first failure.
+            If String.IsNullOrEmpty(defaultQrUrl) Then defaultQrUrl = GetDefaultQrUrl(customerId, CInt(qrCampaign))
             result.FirstOrDefault(Function(qrUrlClient) qrUrlClient.ClientId = validatedClient.ClientId).Accounts.FirstOrDefault(Function(obj2) obj2.AccountId = failedAccount.AccountId).QrUrl = defaultQrUrl
           Next
         Next
@@ -178,7 +179,8 @@ Public Class QRGenerator
     lRequest.Add(lClient)
     Dim lResult As List(Of QRRequest) = Await GetMultipleQRUrlAsync(lRequest, integrationPartnerId, qrCampaign)
     ' Expects one client with one account back. If the service call fails, the list is empty and
-    ' indexing throws.
+    ' a descriptive error is thrown.
+    If lResult.Count = 0 Then Throw New Exception("No QR URL was returned for account '" & pAccountID & "'.")
     Return lResult(0).Accounts(0).QrUrl
   End Function
 
