@@ -241,7 +241,7 @@ Public MustInherit Class ReportBaseXXX
 
             ' If more than one row comes back, the HTML of the last row is kept.
             For Each r As DataRow In localds.Tables("Report").Rows
-                mReportDate = AlmeVo.xNullFunctions.dNull(Me.ReportDate)
+                mReportDate = AlmeVo.xNullFunctions.dNull(r("ReportDate"))
                 mHTML = AlmeVo.xNullFunctions.sNull(r("HTML"))
             Next
 
@@ -376,6 +376,10 @@ Public MustInherit Class ReportBaseXXX
                 Try
                     wsheet.SaveAs(sSavePath, Excel.XlFileFormat.xlOpenXMLWorkbook)
                 Catch ex As Exception
+                    w.Close(False)
+                    x.Quit()
+                    erMsg = ex.Message
+                    Return False
                 End Try
             Else
                 mExcelExtension = ".xls"
@@ -387,6 +391,10 @@ Public MustInherit Class ReportBaseXXX
                 Try
                     wsheet.SaveAs(sSavePath, Excel.XlFileFormat.xlExcel9795)
                 Catch ex As Exception
+                    w.Close(False)
+                    x.Quit()
+                    erMsg = ex.Message
+                    Return False
                 End Try
             End If
 
@@ -422,7 +430,7 @@ Public MustInherit Class ReportBaseXXX
     End Function
     Private Function LoadParams() As OleDb.OleDbParameter()
         ' When the report was streamed to disk through AddHTML, its text is read back here so
-        ' it can be saved. A failed read is ignored and the saved HTML is then empty.
+        ' it can be saved. A failed read is passed on, so SaveReport returns False.
         If mFilePath <> "" And mHTML = "" Then
             Try
                 Dim f As New IO.FileStream(mFilePath, IO.FileMode.Open)
@@ -433,6 +441,7 @@ Public MustInherit Class ReportBaseXXX
                 sr.Dispose()
                 f.Dispose()
             Catch ex As Exception
+                Throw
             End Try
         End If
         ' OLE DB passes parameters by position, not by name, so this order must match the
@@ -690,6 +699,7 @@ Public MustInherit Class ReportBaseXXX
         Else
             Return False
         End If
+        If mImageTags.Contains("[Filepath]") Then Return False
         Return True
     End Function
     Private Function FormatHTML(ByVal sHTML As String) As String
