@@ -155,7 +155,7 @@ Public Class SendLetterRecipient
         Dim newEmailStr = New Text.StringBuilder
         For i As Integer = 0 To sa.Length - 1
             Dim se As String = sa(i).Trim
-            If _Emails.Contains(se.ToLower) = False Then
+            If se <> "" AndAlso se.ToLower <> "null" AndAlso _Emails.Contains(se.ToLower) = False Then
                 Emails.Add(se.ToLower)
                 ' The first kept address is appended without a separator; later ones get "; " in
                 ' front.
