@@ -45,6 +45,10 @@ Public Class SendLetterResult
         "WHERE c.ContactID = " & iNull(Math.Abs(RecipientID), 1)
           End If
           DT.SelectFill(sCombinedSql, "C", ds, sErrors)
+          If sErrors <> "" Then
+            FailReason = sErrors
+            Exit Sub
+          End If
           ' Every returned row overwrites Recipient and Address, so the last row wins; with no
           ' rows both stay unset.
           For Each dr As DataRow In ds.Tables("C").Rows
@@ -65,6 +69,10 @@ Public Class SendLetterResult
         Case Enums.ObjectTypes.Vehicle
           sCombinedSql = "SELECT Name, Address1, Address2, UnitNumber, City, State, ZipCode FROM ClientContacts WHERE ClientContactID = " & iNull(RecipientID, 1)
           DT.SelectFill(sCombinedSql, "C", ds, sErrors)
+          If sErrors <> "" Then
+            FailReason = sErrors
+            Exit Sub
+          End If
           For Each dr As DataRow In ds.Tables("C").Rows
             Recipient = sNull(dr.Item("Name"))
             'combined: Address1, Address2, UnitNumber, City, State, Zip
@@ -82,6 +90,10 @@ Public Class SendLetterResult
           sCombinedSql = "SELECT CASE WHEN ISNULL(DBA, '') <> '' THEN DBA ELSE CompanyName END AS Vendor, Address1, Address2, City, State, Zip " &
            "FROM Vendors WHERE VendorID = " & iNull(RecipientID, 1)
           DT.SelectFill(sCombinedSql, "V", ds, sErrors)
+          If sErrors <> "" Then
+            FailReason = sErrors
+            Exit Sub
+          End If
           For Each dr As DataRow In ds.Tables("V").Rows
             Recipient = sNull(dr.Item("Vendor"))
             'combined: Address1, Address2, City, State, Zip
