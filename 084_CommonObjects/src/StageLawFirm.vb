@@ -44,9 +44,10 @@ Public Class StageLawFirm
         ' "?".
         SQL = "EXEC SaveiColligoFirmStageSetting ?, ?, ?, ?, ?, ?"
 
+        eMsg = ""
         DT.ExecuteSQL(SQL, eMsg, params)
 
-        Return True
+        Return String.IsNullOrEmpty(eMsg)
 
     End Function
 
