@@ -1061,11 +1061,11 @@ Imports StaticObjects.Classes
 
             mRTF = s
             If bChangesMade Then
-                ' The cleanup pass reads the file on disk, which still holds the text saved before
-                ' this parse.
-                CleanUpTheShitThatMicrosoftPutsIn()
+                ' The cleanup pass reads the file on disk, so the parsed text is saved before it
+                ' runs.
                 SaveRTFToTemplatesFolder(docPath)
                 SaveRTFToDatabase(docPath)
+                CleanUpTheShitThatMicrosoftPutsIn()
             End If
         Catch
         End Try
@@ -1516,7 +1516,7 @@ Imports StaticObjects.Classes
             document.Close()
             mBin = IO.File.ReadAllBytes(sFile)
             mRTF = System.Text.Encoding.Default.GetString(mBin)
-            SaveRTFToDatabase(eMsg)
+            If Not SaveRTFToDatabase(eMsg) Then Return False
 
         Catch ex As Exception
             eMsg = ex.Message
