@@ -254,10 +254,11 @@ Public Class TimeMaterialEntry
     Dim SaveString As String = ""
     ' The procedure takes the object type, the entry ID and the current user, in that order.
     SaveString = "EXEC DeleteObject " & iNull(ObjectTypes.TimeMaterialEntry) & ", " & iNull(mTMID) & ", " & iNull(gUsr.RefID)
-    ' Any error text from ExecuteSQL is left in eMsg for the caller; the return value is True in
-    ' every case.
+    ' Any error text from ExecuteSQL is left in eMsg for the caller; the return value is False
+    ' when error text was given.
+    eMsg = ""
     DT.ExecuteSQL(SaveString, eMsg)
-    Return True
+    Return String.IsNullOrEmpty(eMsg)
   End Function
 
   Private mParams() As OleDbParameter
