@@ -270,6 +270,7 @@ Public Class TransactionProcess
                             If bLoadedNeg Then
                                 S = "EXEC RollbackARTransactions " & xNullFunctions.iNull(mTokenID, 1, True)
                                 localDT.ExecuteSQL(S, erMsg, Nothing)
+                                erMsg = "You have attempted to post a negative charge, this action is not allowed within Telmevia.  All transactions have been rolled back."
                                 Return False
                             End If
                         End If
@@ -668,7 +669,9 @@ Public Class TransactionProcess
             End If
 
             If (arSQLS.Count > 0) Then
-                localDT.ExecuteMultiple(arSQLS, "")
+                If Not localDT.ExecuteMultiple(arSQLS, eMsg) Then
+                    Return False
+                End If
             End If
 
             Return True
@@ -864,7 +867,9 @@ Public Class TransactionProcess
             End If
 
             If (arSQLS.Count > 0) Then
-                localDT.ExecuteMultiple(arSQLS, "")
+                If Not localDT.ExecuteMultiple(arSQLS, eMsg) Then
+                    Return False
+                End If
             End If
 
             Return True
