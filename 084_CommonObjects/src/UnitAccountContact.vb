@@ -201,8 +201,9 @@ Public Class UnitAccountContact
     Public Function Delete(ByRef eMsg As String) As Boolean
         Dim sSQL As String = ""
         sSQL = CStr("EXEC DeleteObject " & xNullFunctions.iNull(Enums.ObjectTypes.Email, 1, True) & ", " & xNullFunctions.iNull(mContact.ContactID, 1, True) & ", " & xNullFunctions.iNull(mUserRefID, 1, True))
+        eMsg = ""
         DT.ExecuteSQL(sSQL, eMsg, Nothing)
-        Return True
+        Return String.IsNullOrEmpty(eMsg)
     End Function
 
     Public Function Copy() As UnitAccountContact
