@@ -61,11 +61,14 @@ Public Class ViewerConfig
 
 		If System.IO.File.Exists(gmUserSettingsPath & System.Enum.GetName(GetType(ViewerTypes), mViewerType) & "vwrcfg.bin") Then
 			objectstream = New FileStream(gmUserSettingsPath & System.Enum.GetName(GetType(ViewerTypes), mViewerType) & "vwrcfg.bin", FileMode.Open)
-			Dim obj As ViewerConfig = DirectCast(formatter.Deserialize(objectstream), ViewerConfig)
-			objectstream.Flush()
-			objectstream.Close()
-			mShowGrid = obj.ShowGrid
-			mAutoLoad = obj.AutoLoad
+			Try
+				Dim obj As ViewerConfig = DirectCast(formatter.Deserialize(objectstream), ViewerConfig)
+				objectstream.Flush()
+				mShowGrid = obj.ShowGrid
+				mAutoLoad = obj.AutoLoad
+			Finally
+				objectstream.Close()
+			End Try
 
 		Else
 			' No preferences set
