@@ -805,6 +805,13 @@
             Me.mArchStatusOpen = s.ArchStatusOpen
             Me.mArchStatusRejected = s.ArchStatusRejected
             Me.mSimpleView = s.SimpleView
+            Me.mInvoiced = s.Invoiced
+            Me.mAssignedTo = s.AssignedTo
+            Me.mBulkPrintAll = s.BulkPrintAll
+            Me.mArchRequestTypes = s.ArchRequestTypes
+            Me.mShowHomeownerEntries = s.ArchShowHomeownerEntries
+            Me.mShowCalUserEntries = s.ArchShowCalUserEntries
+            Me.mExcludeHomeFromAutoLoad = s.ExcludeHomeFromAutoLoad
             Me.mIncludeClosedItemsFromBulkPrint = s.IncludeClosedItemsFromBulkPrint
             Me.mSortByStreetName = s.SortByStreetName
 
