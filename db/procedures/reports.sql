@@ -545,20 +545,22 @@ $$;
 
 -- Delinquency letters: "EXEC GetDelinquencyPrintInfo <DelinquencyID>, <ActionID>, '<AsOfDate>', <TAcctID>" ->
 -- the delinquency with its account's letter fields and the amount due as of the date (in the
--- transaction account, when given).
+-- transaction account, when given), and the group and transaction account that the coupon's lockbox code is looked up by.
 CREATE OR REPLACE FUNCTION GetDelinquencyPrintInfo(DelinquencyID integer, ActionID integer, AsOfDate timestamp, TAcctID integer)
 RETURNS TABLE (DelinquencyID integer, DelinquencyDate timestamp, DelinquencyDescription text, StageID integer, ActionDate timestamp, Action text,
   FeeAmount numeric, ClientID integer, ClientName varchar, ClientLegalName varchar, ClientCode varchar, ManagerName text, ManagerEmail varchar,
   MgmtCoName varchar, UnitAccountID integer, AccountNumber varchar, CouponAccountNum text, UnitID integer, LotNumber integer, UnitNumber varchar,
   UnitAddress1 varchar, UnitAddress2 varchar, UnitCity varchar, UnitState varchar, UnitZip varchar, OwnerName varchar, FirstName1 varchar,
   LastName1 varchar, InCareOf varchar, MailingUnitNumber varchar, MailingAddress1 varchar, MailingAddress2 varchar, MailingCity varchar,
-  MailingState varchar, MailingZip varchar, MailingCountry varchar, TotalAmountDue numeric, AsOfDate timestamp, CurrentDate date, UnitAddress varchar)
+  MailingState varchar, MailingZip varchar, MailingCountry varchar, TotalAmountDue numeric, AsOfDate timestamp, CurrentDate date, UnitAddress varchar,
+  GroupID integer, TAcctID integer)
 LANGUAGE sql STABLE AS $$
   SELECT d.DelinquencyID, d.DelinquencyDate::timestamp, d.Description::text, d.StageID, a.ActionDate::timestamp, a.Action::text,
     COALESCE(a.FeeAmount, d.FeeAmount)::numeric, p.ClientID, p.ClientName, p.ClientLegalName, p.ClientCode, p.ManagerName, p.ManagerEmail,
     p.MgmtCoName, p.UnitAccountID, p.AccountNumber, p.CouponAccountNum, p.UnitID, p.LotNumber, p.UnitNumber, p.UnitAddress1, p.UnitAddress2,
     p.UnitCity, p.UnitState, p.UnitZip, p.OwnerName, p.FirstName1, p.LastName1, p.InCareOf, p.MailingUnitNumber, p.MailingAddress1,
-    p.MailingAddress2, p.MailingCity, p.MailingState, p.MailingZip, p.MailingCountry, p.TotalAmountDue, $3, CURRENT_DATE, p.UnitAddress1
+    p.MailingAddress2, p.MailingCity, p.MailingState, p.MailingZip, p.MailingCountry, p.TotalAmountDue, $3, CURRENT_DATE, p.UnitAddress1,
+    d.GroupID, COALESCE(NULLIF($4, 0), d.TAcctID)
   FROM Delinquencies d
   LEFT JOIN DelinquencyActions a ON a.DelinquencyActionID = $2 AND a.DelinquencyID = d.DelinquencyID
   CROSS JOIN LATERAL rprt_account_print_info(d.UnitAccountID, $3, NULLIF($4, 0)) p
