@@ -752,8 +752,9 @@ LANGUAGE sql AS $$ DELETE FROM LinkVendorToActivityType l WHERE l.VendorID = $1 
 CREATE OR REPLACE FUNCTION InsertVendorToActivityType(VendorID integer, ActivityTypeID integer) RETURNS TABLE (NewID integer)
 LANGUAGE sql AS $$ INSERT INTO LinkVendorToActivityType (VendorID, ActivityTypeID) VALUES ($1, $2) RETURNING LinkID $$;
 
--- Vendor, ucVendorInfo: "EXEC LoadVendorToActivityTypes <VendorID>" -> the vendor's activity types.
-CREATE OR REPLACE FUNCTION LoadVendorToActivityTypes(VendorID integer) RETURNS TABLE (VendorID integer, ActivityTypeID integer, ActivityType varchar)
+-- Vendor, ucVendorInfo: "EXEC LoadVendorToActivityTypes <VendorID>" -> the vendor's activity types as VendorTypeID, VendorType.
+DROP FUNCTION IF EXISTS LoadVendorToActivityTypes(integer);
+CREATE OR REPLACE FUNCTION LoadVendorToActivityTypes(VendorID integer) RETURNS TABLE (VendorID integer, VendorTypeID integer, VendorType varchar)
 LANGUAGE sql STABLE AS $$
   SELECT l.VendorID, l.ActivityTypeID, t.ActivityType FROM LinkVendorToActivityType l JOIN VendorActivityTypes t ON t.ActivityTypeID = l.ActivityTypeID
   WHERE l.VendorID = $1 ORDER BY t.ActivityType
