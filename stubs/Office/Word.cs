@@ -80,7 +80,8 @@ namespace Microsoft.Office.Interop.Word
         internal Document(Documents owner, byte[] content) { this.owner = owner; this.content = content; }
         public string FullName { get; internal set; } = "";
         public Application Application => owner.App;
-        public Window ActiveWindow { get; } = new Window();
+        private Window activeWindow;
+        public Window ActiveWindow => activeWindow ?? (activeWindow = new Window(this));
         public MailMerge MailMerge { get; } = new MailMerge();
         public Fields Fields { get; } = new Fields();
         /// <summary>Prints the document exported as PDF through the system's print command (lp), on the application's ActivePrinter (the default printer when none).</summary>
@@ -182,7 +183,8 @@ namespace Microsoft.Office.Interop.Word
 
     public class Window
     {
-        public Selection Selection { get; } = new Selection();
+        internal Window(Document doc) { Selection = new Selection(doc); }
+        public Selection Selection { get; }
     }
 
     public partial class Range { }
@@ -203,14 +205,18 @@ namespace Microsoft.Office.Interop.Word
         public float LineUnitAfter { get; set; }
     }
 
-    /// <summary>The insertion point: the paragraphs typed so far.</summary>
+    /// <summary>The insertion point at the document's end: the paragraphs typed so far, and the text typed into the document.</summary>
     public class Selection
     {
+        private readonly Document doc;
+        internal Selection(Document doc) { this.doc = doc; }
         public Range Range { get; } = new Range();
         public Font Font { get; } = new Font();
         public ParagraphFormat ParagraphFormat { get; } = new ParagraphFormat();
         public int Paragraphs { get; private set; } = 1;
         public void TypeParagraph() { Paragraphs++; }
+        /// <summary>Types the text into the document at the insertion point.</summary>
+        public void TypeText(string Text) { doc.Text.Append(Text); doc.Saved = false; }
         public void WholeStory() { }
     }
 
