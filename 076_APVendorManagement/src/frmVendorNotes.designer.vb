@@ -51,7 +51,7 @@ Partial Class frmVendorNotes
         Me.txtDate = New ControlsLib.DJTextBox()
         Me.txtTime = New ControlsLib.DJTextBox()
         Me.txtCategory = New ControlsLib.DJTextBox()
-        Me.spNote = New DevExpress.XtraSpellChecker.SpellChecker()
+        Me.spNote = New DevExpress.XtraSpellChecker.SpellChecker(Me.components)
         Me.txtNote = New DevExpress.XtraEditors.MemoEdit()
         Me.Panel1 = New System.Windows.Forms.Panel()
         Me.uDocs = New CaliberDocuments.ucDXDocuments()
