@@ -127,6 +127,10 @@ Partial Public Class ucVendorInfo
 			''==========================
 			strSQL = "EXEC LoadAcctTerms"
 			DT.SelectFill(strSQL, "PT", ds, strError)
+			If strError <> "" Then
+				MsgBox(strError, MsgBoxStyle.Exclamation, gBrandName)
+				Return
+			End If
 
 			For Each dr As DataRow In ds.Tables("PT").Rows
 				li = New Common_Objects.ListItem
