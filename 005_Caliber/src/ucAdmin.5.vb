@@ -246,7 +246,7 @@ Partial Public Class ucAdmin
 
             If lr.BankAccountNumber > 0 And lr.LockboxID > 0 Then
                 sSQL = "EXEC AUTO_LockboxAlreadyPosted " & xNullFunctions.iNull(lr.BankDataType, 1, True) & ", " _
-                    & xNullFunctions.iNull(lr.LockboxID, 1, True) & ", " _
+                    & xNullFunctions.lNull(lr.LockboxID, 1, True) & ", " _
                     & xNullFunctions.lNull(lr.BankAccountNumber, 1, True)
                 DT.SelectScalarObject(sSQL, bAlreadyPosted, "b", sError)
             End If
@@ -276,7 +276,7 @@ Partial Public Class ucAdmin
                                 dRow("PostingDate") = xNullFunctions.dNull(lr.PostingDate, 0, True)
                             End If
                             dRow("Posting Code ID") = xNullFunctions.sNull(lr.BankAccountNumber, 0, True)
-                            dRow("LockboxCheckID") = xNullFunctions.iNull(lr.LockboxID, 0, True)
+                            dRow("LockboxCheckID") = xNullFunctions.lNull(lr.LockboxID, 0, True)
                             dRow("RecordID") = lr.RecordID
                             dRow("LockboxCheckType") = lr.BankDataType
                             dRow("AccountNumber") = xNullFunctions.iNull(aRow("UnitAccountID"), 0, True)
