@@ -335,7 +335,10 @@ Public Class frmDepositSlipLayouts
         If cboDepositSlipSettings.SelectedItem Is Nothing = False AndAlso TypeOf cboDepositSlipSettings.SelectedItem Is DepositSlipSetting Then
             If MsgBox("Are you sure you want to delete this Deposit Slip setting?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Confirm Delete") = MsgBoxResult.Yes Then
                 Dim mDSS As DepositSlipSetting = cboDepositSlipSettings.SelectedItem
-                mDSS.Delete(Globals.DT, sError)
+                If Not mDSS.Delete(Globals.DT, sError) Then
+                    MsgBox("An error occurred while trying to delete this Deposit Slip setting.  The error was:  " & sError, MsgBoxStyle.Exclamation, "Deposit Slip Settings Delete Error")
+                    Exit Sub
+                End If
                 cboDepositSlipSettings.Items.Remove(cboDepositSlipSettings.SelectedItem)
                 ResetForm()
             End If
