@@ -353,8 +353,11 @@ Public Class frmDepositItems
             curDeposit.DepositDate = sd.SelectedDate.ToShortDateString()
             lblDepositDate.Text = curDeposit.DepositDate.ToShortDateString()
             lblStatus.Text = "Closed"
-            curDeposit.Save(errmsg)
             NeedToReload = True
+            If Not curDeposit.Save(errmsg) Then
+                MsgBox(errmsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+                Exit Sub
+            End If
             If MsgBox("Would you like to create a deposit slip now?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Create Deposit Slip") = MsgBoxResult.Yes Then
                 ' A real date is passed here, so CreateDepositSlip does not ask for the date
                 ' again.
