@@ -95,7 +95,11 @@ Public Class CheckPage
         mStub.ImageType = Enums.PaymentImageTypes.Stub
         ' Must run after the check image is sized, because VoidedCheckImage copies its dimensions.
         ' Every page after the first gets a blank check marked VOID.
-        If pn > 1 Then mCheck.Image = VoidedCheckImage(res)
+        If pn > 1 Then
+            Dim blankCheck As Bitmap = mCheck.Image
+            mCheck.Image = VoidedCheckImage(res)
+            If blankCheck IsNot Nothing Then blankCheck.Dispose()
+        End If
     End Sub
 
     ''' <summary>
