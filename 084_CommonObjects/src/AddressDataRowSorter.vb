@@ -113,17 +113,22 @@ Public Class AddressDataRowSorter
 
 						Case LastSortTypes.LotNumber
 							Dim bIsNumeric As Boolean = True
+							Dim bXIsNumeric As Boolean = True
+							Dim bYIsNumeric As Boolean = True
 							Dim xLotNum As Integer
 							Dim yLotNum As Integer
+							' Lot numbers keep the unit number order above.
 							Try
 								xLotNum = Integer.Parse(CType(x, DataRow).Item("LotNumber"))
 							Catch ex As Exception
 								bIsNumeric = False
+								bXIsNumeric = False
 							End Try
 							Try
 								yLotNum = Integer.Parse(CType(y, DataRow).Item("LotNumber"))
 							Catch ex As Exception
 								bIsNumeric = False
+								bYIsNumeric = False
 							End Try
 
 							If bIsNumeric Then
@@ -135,7 +140,10 @@ Public Class AddressDataRowSorter
 									iResult = 0
 								End If
 							Else
-								If CType(x, DataRow).Item("LotNumber").ToString <> "" Or CType(y, DataRow).Item("LotNumber").ToString <> "" Then
+								If bXIsNumeric <> bYIsNumeric Then
+									iResult = If(bXIsNumeric, -1, 1)
+									If CType(x, DataRow).Item("LotNumber").ToString = "" Or CType(y, DataRow).Item("LotNumber").ToString = "" Then iResult = -iResult
+								ElseIf CType(x, DataRow).Item("LotNumber").ToString <> "" Or CType(y, DataRow).Item("LotNumber").ToString <> "" Then
 									iResult = String.Compare(CType(x, DataRow).Item("LotNumber").ToString, CType(y, DataRow).Item("LotNumber").ToString)
 								Else
 									iResult = 0
