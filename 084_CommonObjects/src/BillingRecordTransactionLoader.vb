@@ -415,7 +415,8 @@ Public Class BillingRecordTransactionLoader
                                         ' Gives the amount per square foot. For example, 1,000.00
                                         ' over 4,000 billable sq. ft. is 0.25, so a 1,200 sq. ft.
                                         ' unit is charged 300.00.
-                                        SQFT_frac = br.Amount / busySQFT
+                                        ' With no billable sq. ft. at all, every unit's share is 0.
+                                        If busySQFT <> 0 Then SQFT_frac = br.Amount / busySQFT Else SQFT_frac = 0
                                         tempBr.Amount = RoundCurrency(br.Rounding, Math.Round(CDec(SQFT_frac * iNull(row("BillableSQFT"))), 2))
                                         sqftTotal += iNull(row("BillableSQFT"))
                                     Case -3, -5
