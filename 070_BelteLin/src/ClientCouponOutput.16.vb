@@ -81,9 +81,8 @@ Partial Public Class ClientCouponOutput
                         Dim params As OleDb.OleDbParameter() = {BuildParam.BuildParam(OleDb.OleDbType.Integer, mClientID, "@ClientID", ParameterDirection.Input, 0),
                                                                 BuildParam.BuildParam(OleDb.OleDbType.Integer, cbr.BillingRecordID, "@BillingRecordID", ParameterDirection.Input, 0)}
                         If Not DT.ExecuteSPScalarInteger("[GetTotalSQFootage]", params, totalSQFT, erMsg) Then Return False
-                        ' GetTotalSQFootage must return a nonzero total. A zero total throws, and
-                        ' the inner catch returns that exception in erMsg.
-                        monthlyPerSqFtAmt = cbr.Amount / totalSQFT
+                        ' A zero total gives a rate of 0, so each coupon's square-foot amount is 0.
+                        If totalSQFT <> 0 Then monthlyPerSqFtAmt = cbr.Amount / totalSQFT Else monthlyPerSqFtAmt = 0
                     End If
 
                     If cbr.CalcType = -1 Then
