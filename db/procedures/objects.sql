@@ -1808,10 +1808,15 @@ LANGUAGE sql STABLE AS $$
   SELECT * FROM DelinquencyProcesses p WHERE p.ProcessID = $1
 $$;
 
--- DelinquencyProcess.LoadStages: "EXEC LoadDelinquencyStages <ProcessID>" -> the process's stages in order.
-CREATE OR REPLACE FUNCTION LoadDelinquencyStages(p_ProcessID integer) RETURNS SETOF DelinquencyStages
+-- DelinquencyProcess.LoadStages: "EXEC LoadDelinquencyStages <ProcessID>" -> the process's stages in order, with
+-- the name of each stage's template (TemplateName), which DelinquencyStage(row) reads.
+DROP FUNCTION IF EXISTS LoadDelinquencyStages(integer);
+DROP VIEW IF EXISTS DelinquencyStageRow;
+CREATE VIEW DelinquencyStageRow AS
+  SELECT s.*, (SELECT t.Name::varchar FROM Templates t WHERE t.TemplateID = s.TemplateID) AS TemplateName FROM DelinquencyStages s;
+CREATE OR REPLACE FUNCTION LoadDelinquencyStages(p_ProcessID integer) RETURNS SETOF DelinquencyStageRow
 LANGUAGE sql STABLE AS $$
-  SELECT * FROM DelinquencyStages s WHERE s.ProcessID = $1 AND NOT s.IsDeleted ORDER BY s.DisplayOrder
+  SELECT * FROM DelinquencyStageRow s WHERE s.ProcessID = $1 AND NOT s.IsDeleted ORDER BY s.DisplayOrder
 $$;
 
 -- DelinquencyProcess, DelinquencyProcessing: "EXEC LoadClientDelinquencyStages <ClientID>" -> every stage as
