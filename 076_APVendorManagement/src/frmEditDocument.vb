@@ -35,8 +35,10 @@ Public Class frmEditDocument
                 curDoc.DocPath = ofd.FileName
                 ' report.v2.docx gives docx; with no dot in the file name it is empty.
                 curDoc.Extension = IO.Path.GetExtension(curDoc.DocPath).TrimStart("."c)
-                ' Copies the typed title into curDoc before uploading and sets DialogResult to OK.
+                ' Copies the typed title into curDoc before uploading; the OK it sets is cleared
+                ' until the upload succeeds, so a failed upload leaves the dialog open.
                 btnSave.PerformClick()
+                Me.DialogResult = Windows.Forms.DialogResult.None
                 upload = curDoc.UploadFile(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr), ofd.FileName, err, True)
 
                 If upload = True Then
