@@ -301,6 +301,9 @@ Partial Module Functions
 
         strSQL = "SELECT GroupName, ParentID, ParentType FROM Groups WHERE GroupID = " & xNullFunctions.iNull(GroupID, 1)
         DT.SelectFill(strSQL, "G", ds, strError)
+        If strError <> "" Then
+            Throw New Exception(strError)
+        End If
         For Each r As DataRow In ds.Tables("G").Rows
             'If ParentType = 1 then ID of the group is int32 in the ParentID column;
             'If ParentType = 2 then user name
