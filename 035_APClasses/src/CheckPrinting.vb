@@ -52,9 +52,6 @@ Public Class CheckPrinting
     Private clstTop As New CheckedListBox
     Private clstColumns As New CheckedListBox
     ''' <summary>
-    ''' Stays -1 until LoadRows finds the first column flagged visible.
-    ''' </summary>
-    ''' <summary>
     ''' Pages in order with page 1 first; DrawStub adds the rest.
     ''' </summary>
     Private mCheckPages As New ArrayList
