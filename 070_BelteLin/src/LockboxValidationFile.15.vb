@@ -296,14 +296,7 @@ Partial Public Class LockboxValidationFile
 
                 xmlDoc.Save(vStreamWriter)
 
-                vStreamWriter.Flush()
-                vFileStream.Flush()
-
-                vStreamWriter.Close()
-                vFileStream.Close()
-
-                vStreamWriter.Dispose()
-                vFileStream.Dispose()
+                ' Leaving the Using blocks flushes and closes the writer, then the file.
                 Return True
                 End Using
                 End Using
