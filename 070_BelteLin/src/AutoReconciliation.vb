@@ -751,9 +751,7 @@ Public Class AutoReconciliation
         'This function uses a slightly different import method than the other imports due to the structure of the file
         Try
             'Open the file for reading and strip out any line breaks
-            Dim sr As New IO.StreamReader(filePath)
-            Dim s As String = sr.ReadToEnd
-            sr.Close()
+            Dim s As String = IO.File.ReadAllText(filePath)
             'Remove all line breaks within a line
             s = s.Replace("/88", "")
             'Adjust the line break and comma for records that start with "16"
@@ -888,9 +886,7 @@ Public Class AutoReconciliation
         'This function uses a slightly different import method than the other imports due to the structure of the file
         Try
             'Open the file for reading
-            Dim sr As New IO.StreamReader(filePath)
-            Dim s As String = sr.ReadToEnd
-            sr.Close()
+            Dim s As String = IO.File.ReadAllText(filePath)
             s = s.Replace("/", vbCrLf)
 
             Dim lines() As String = s.Split(New Char() {ControlChars.Cr, ControlChars.Lf})
@@ -1054,9 +1050,7 @@ Public Class AutoReconciliation
         'This function uses a slightly different import method than the other imports due to the structure of the file
         Try
             'Open the file for reading
-            Dim sr As New IO.StreamReader(filePath)
-            Dim s As String = sr.ReadToEnd
-            sr.Close()
+            Dim s As String = IO.File.ReadAllText(filePath)
             s = s.Replace("/", vbCrLf)
 
             Dim lines() As String = s.Split(New Char() {ControlChars.Cr, ControlChars.Lf})
@@ -1683,9 +1677,7 @@ Public Class AutoReconciliation
         'This function uses a slightly different import method than the other imports due to the structure of the file
         Try
             'Open the file for reading
-            Dim sr As New IO.StreamReader(filePath)
-            Dim s As String = sr.ReadToEnd
-            sr.Close()
+            Dim s As String = IO.File.ReadAllText(filePath)
             s = s.Replace("/", vbCrLf)
 
             Dim lines() As String = s.Split(New Char() {ControlChars.Cr, ControlChars.Lf})
@@ -1849,9 +1841,7 @@ Public Class AutoReconciliation
         'This function uses a slightly different import method than the other imports due to the structure of the file
         Try
             'Open the file for reading
-            Dim sr As New IO.StreamReader(filePath)
-            Dim s As String = sr.ReadToEnd
-            sr.Close()
+            Dim s As String = IO.File.ReadAllText(filePath)
             s = s.Replace("/", vbCrLf)
 
             Dim lines() As String = s.Split(New Char() {ControlChars.Cr, ControlChars.Lf})
