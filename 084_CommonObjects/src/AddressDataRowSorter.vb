@@ -72,83 +72,11 @@ Public Class AddressDataRowSorter
 					Select Case mLastSortType
 
 						Case LastSortTypes.UnitNumber
-							Dim bIsNumeric As Boolean = True
-							Dim bXIsNumeric As Boolean = True
-							Dim bYIsNumeric As Boolean = True
-							Dim xNum As Integer
-							Dim yNum As Integer
-							' A blank value sorts first, then values that parse, then the rest, as with
-							' "12" against "12A". When neither parses, the rows fall back to a string compare.
-							Try
-								xNum = Integer.Parse(CType(x, DataRow).Item("UnitNumber"))
-							Catch ex As Exception
-								bIsNumeric = False
-								bXIsNumeric = False
-							End Try
-							Try
-								yNum = Integer.Parse(CType(y, DataRow).Item("UnitNumber"))
-							Catch ex As Exception
-								bIsNumeric = False
-								bYIsNumeric = False
-							End Try
-
-							If bIsNumeric Then
-								If xNum > yNum Then
-									iResult = 1
-								ElseIf xNum < yNum Then
-									iResult = -1
-								Else
-									iResult = 0
-								End If
-							Else
-								If bXIsNumeric <> bYIsNumeric Then
-									iResult = If(bXIsNumeric, -1, 1)
-									If CType(x, DataRow).Item("UnitNumber").ToString = "" Or CType(y, DataRow).Item("UnitNumber").ToString = "" Then iResult = -iResult
-								ElseIf CType(x, DataRow).Item("UnitNumber").ToString <> "" Or CType(y, DataRow).Item("UnitNumber").ToString <> "" Then
-									iResult = String.Compare(CType(x, DataRow).Item("UnitNumber").ToString, CType(y, DataRow).Item("UnitNumber").ToString)
-								Else
-									iResult = 0
-								End If
-							End If
+							iResult = CompareNumberOrText(CType(x, DataRow), CType(y, DataRow), "UnitNumber")
 
 						Case LastSortTypes.LotNumber
-							Dim bIsNumeric As Boolean = True
-							Dim bXIsNumeric As Boolean = True
-							Dim bYIsNumeric As Boolean = True
-							Dim xLotNum As Integer
-							Dim yLotNum As Integer
-							' Lot numbers keep the unit number order above.
-							Try
-								xLotNum = Integer.Parse(CType(x, DataRow).Item("LotNumber"))
-							Catch ex As Exception
-								bIsNumeric = False
-								bXIsNumeric = False
-							End Try
-							Try
-								yLotNum = Integer.Parse(CType(y, DataRow).Item("LotNumber"))
-							Catch ex As Exception
-								bIsNumeric = False
-								bYIsNumeric = False
-							End Try
-
-							If bIsNumeric Then
-								If xLotNum > yLotNum Then
-									iResult = 1
-								ElseIf xLotNum < yLotNum Then
-									iResult = -1
-								Else
-									iResult = 0
-								End If
-							Else
-								If bXIsNumeric <> bYIsNumeric Then
-									iResult = If(bXIsNumeric, -1, 1)
-									If CType(x, DataRow).Item("LotNumber").ToString = "" Or CType(y, DataRow).Item("LotNumber").ToString = "" Then iResult = -iResult
-								ElseIf CType(x, DataRow).Item("LotNumber").ToString <> "" Or CType(y, DataRow).Item("LotNumber").ToString <> "" Then
-									iResult = String.Compare(CType(x, DataRow).Item("LotNumber").ToString, CType(y, DataRow).Item("LotNumber").ToString)
-								Else
-									iResult = 0
-								End If
-							End If
+							' Lot numbers keep the unit number order.
+							iResult = CompareNumberOrText(CType(x, DataRow), CType(y, DataRow), "LotNumber")
 						' With None, rows at the same street address compare equal.
 						Case LastSortTypes.None
 							iResult = 0
@@ -159,5 +87,44 @@ Public Class AddressDataRowSorter
 
 		Return iResult
 
+	End Function
+
+	''' <summary>
+	''' Compares one column of two rows. A blank value sorts first, then values that parse, then the
+	''' rest, as with "12" against "12A". When neither parses, the rows fall back to a string compare.
+	''' </summary>
+	Private Shared Function CompareNumberOrText(x As DataRow, y As DataRow, column As String) As Integer
+		Dim bXIsNumeric As Boolean = True
+		Dim bYIsNumeric As Boolean = True
+		Dim xNum As Integer
+		Dim yNum As Integer
+		Try
+			xNum = Integer.Parse(x.Item(column))
+		Catch ex As Exception
+			bXIsNumeric = False
+		End Try
+		Try
+			yNum = Integer.Parse(y.Item(column))
+		Catch ex As Exception
+			bYIsNumeric = False
+		End Try
+
+		If bXIsNumeric AndAlso bYIsNumeric Then
+			If xNum > yNum Then
+				Return 1
+			ElseIf xNum < yNum Then
+				Return -1
+			Else
+				Return 0
+			End If
+		ElseIf bXIsNumeric <> bYIsNumeric Then
+			Dim iResult As Integer = If(bXIsNumeric, -1, 1)
+			If x.Item(column).ToString = "" Or y.Item(column).ToString = "" Then iResult = -iResult
+			Return iResult
+		ElseIf x.Item(column).ToString <> "" Or y.Item(column).ToString <> "" Then
+			Return String.Compare(x.Item(column).ToString, y.Item(column).ToString)
+		Else
+			Return 0
+		End If
 	End Function
 End Class
