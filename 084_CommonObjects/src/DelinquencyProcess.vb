@@ -252,27 +252,19 @@ Imports SharedObjects
         Dim sw As Stopwatch = Stopwatch.StartNew()
 
         Try
-            ' Exceptions from the count are caught here and thrown again, so they reach the
-            ' outer Catch.
-            Try
-                Dim Count As Integer = 0
-                Dim parameters As New ArrayList
-                parameters.Add(BuildParam(OleDbType.Integer, mProcessID, "@ProcessID", ParameterDirection.Input, 0))
+            Dim Count As Integer = 0
+            Dim parameters As New ArrayList
+            parameters.Add(BuildParam(OleDbType.Integer, mProcessID, "@ProcessID", ParameterDirection.Input, 0))
 
-                If Not DT.ExecuteSPScalarInteger("[GetDelinquencyCountForDelinquencyProcess]", parameters.ToArray(GetType(OleDbParameter)), Count, erMsg) Then
-                    Return False
-                End If
+            ' erMsg is passed ByVal, so any message from ExecuteSPScalarInteger never reaches the
+            ' caller. An exception from the count reaches the Catch below and is thrown again, so
+            ' a failed query is not taken as no items.
+            If Not DT.ExecuteSPScalarInteger("[GetDelinquencyCountForDelinquencyProcess]", parameters.ToArray(GetType(OleDbParameter)), Count, erMsg) Then
+                Return False
+            End If
 
-                ' Example: a count of 3 gives True, and a count of 0 gives False.
-                Return Count > 0
-
-            Catch ex As Exception
-                ' erMsg is passed ByVal, so this message and any message from
-                ' ExecuteSPScalarInteger never reach the caller. The exception is thrown
-                ' again so a failed query is not taken as no items.
-                erMsg = ex.ToString
-                Throw
-            End Try
+            ' Example: a count of 3 gives True, and a count of 0 gives False.
+            Return Count > 0
         Catch ex As Exception
             MethodTimeLogger.Fault(GetType(DelinquencyProcess).GetMethod("DoIStillHaveAnyDelinquencyItems", New Type() {GetType(String)}), ex)
             Throw
