@@ -346,7 +346,7 @@ Public Class DelinquencyStageOverride
         Get
             ' The field holds DBNull only when it was loaded from a row. Until then it holds
             ' Nothing.
-            If mbAmountCalculationType Is Nothing OrElse mbAmountCalculationType Is DBNull.Value Then
+            If InheritsFromStage(mbAmountCalculationType) Then
                 Return mDelStage.AmountCalculationType
             Else
                 Return CType(mbAmountCalculationType, DelinquencyAmountCalculationTypes)
@@ -521,95 +521,100 @@ Public Class DelinquencyStageOverride
 
     End Sub
     ''' <summary>
+    ''' True when a field holds no value of its own: DBNull (inherit from the base stage) or
+    ''' Nothing (never loaded, as CollateStatementsAndLetters when the row has no such column).
+    ''' </summary>
+    Private Shared Function InheritsFromStage(value As Object) As Boolean
+        Return value Is Nothing OrElse value Is DBNull.Value
+    End Function
+    ''' <summary>
     ''' Builds the parameters for SaveDelinquencyOverride. It first overwrites every field still
     ''' holding DBNull or Nothing with the base stage's value, so each comparison further down sees a concrete
     ''' value. After this runs, the object no longer holds DBNull for those fields.
     ''' </summary>
     Private Function LoadDBParameters() As OleDbParameter()
-        If mSendLetter Is Nothing OrElse mSendLetter Is DBNull.Value Then
+        If InheritsFromStage(mSendLetter) Then
             mSendLetter = mDelStage.SendLetter
         End If
-        If mSendLetterOptional Is Nothing OrElse mSendLetterOptional Is DBNull.Value Then
+        If InheritsFromStage(mSendLetterOptional) Then
             mSendLetterOptional = mDelStage.SendLetterOptional
         End If
-        If mSendStatement Is Nothing OrElse mSendStatement Is DBNull.Value Then
+        If InheritsFromStage(mSendStatement) Then
             mSendStatement = mDelStage.SendStatement
         End If
-        If mSendStatementOptional Is Nothing OrElse mSendStatementOptional Is DBNull.Value Then
+        If InheritsFromStage(mSendStatementOptional) Then
             mSendStatementOptional = mDelStage.SendStatementOptional
         End If
-        If mStatementHold Is Nothing OrElse mStatementHold Is DBNull.Value Then
+        If InheritsFromStage(mStatementHold) Then
             mStatementHold = mDelStage.StatementHold
         End If
-        If mStatementNote Is Nothing OrElse mStatementNote Is DBNull.Value Then
+        If InheritsFromStage(mStatementNote) Then
             mStatementNote = mDelStage.StatementNote
         End If
-        If mIncludeCoupon Is Nothing OrElse mIncludeCoupon Is DBNull.Value Then
+        If InheritsFromStage(mIncludeCoupon) Then
             mIncludeCoupon = mDelStage.IncludeCoupon
         End If
-        If mOverrideMailMatrix Is Nothing OrElse mOverrideMailMatrix Is DBNull.Value Then
+        If InheritsFromStage(mOverrideMailMatrix) Then
             mOverrideMailMatrix = mDelStage.OverrideMailMatrix
         End If
-        If mTemplateID Is Nothing OrElse mTemplateID Is DBNull.Value Then
+        If InheritsFromStage(mTemplateID) Then
             mTemplateID = mDelStage.TemplateID
         End If
-        If mAssessFine Is Nothing OrElse mAssessFine Is DBNull.Value Then
+        If InheritsFromStage(mAssessFine) Then
             mAssessFine = mDelStage.AssessFine
         End If
-        If mFollowUpDays Is Nothing OrElse mFollowUpDays Is DBNull.Value Then
+        If InheritsFromStage(mFollowUpDays) Then
             mFollowUpDays = mDelStage.FollowUpDays
         End If
-        If mDisplayOrder Is Nothing OrElse mDisplayOrder Is DBNull.Value Then
+        If InheritsFromStage(mDisplayOrder) Then
             mDisplayOrder = mDelStage.DisplayOrder
         End If
-        If mDoNotAcceptPayment Is Nothing OrElse mDoNotAcceptPayment Is DBNull.Value Then
+        If InheritsFromStage(mDoNotAcceptPayment) Then
             mDoNotAcceptPayment = mDelStage.DoNotAcceptPayment
         End If
-        If mDoNotSendViolation1 Is Nothing OrElse mDoNotSendViolation1 Is DBNull.Value Then
+        If InheritsFromStage(mDoNotSendViolation1) Then
             mDoNotSendViolation1 = mDelStage.DoNotSendViolation
         End If
-        If mDoNotAllowWebLogin Is Nothing OrElse mDoNotAllowWebLogin Is DBNull.Value Then
+        If InheritsFromStage(mDoNotAllowWebLogin) Then
             mDoNotAllowWebLogin = mDelStage.DoNotAllowWebLogin
         End If
-        If mShowOnReports Is Nothing OrElse mShowOnReports Is DBNull.Value Then
+        If InheritsFromStage(mShowOnReports) Then
             mShowOnReports = mDelStage.ShowOnReports
         End If
-        If mManualStage Is Nothing OrElse mManualStage Is DBNull.Value Then
+        If InheritsFromStage(mManualStage) Then
             mManualStage = mDelStage.ManualStage
         End If
-        If mResaleStatusID Is Nothing OrElse mResaleStatusID Is DBNull.Value Then
+        If InheritsFromStage(mResaleStatusID) Then
             mResaleStatusID = mDelStage.ResaleStatusID
         End If
-        If mAutoClose Is Nothing OrElse mAutoClose Is DBNull.Value Then
+        If InheritsFromStage(mAutoClose) Then
             mAutoClose = mDelStage.AutoClose
         End If
-        If mSendToAllUnitAddressess Is Nothing OrElse mSendToAllUnitAddressess Is DBNull.Value Then
+        If InheritsFromStage(mSendToAllUnitAddressess) Then
             mSendToAllUnitAddressess = mDelStage.SendToAllUnitAddressess
         End If
-        ' This field also checks for Nothing, because the constructor leaves it unset when the
-        ' row's table has no CollateStatementsAndLetters column.
-        If mCollateStatementsAndLetters Is Nothing OrElse mCollateStatementsAndLetters Is DBNull.Value Then
+        If InheritsFromStage(mCollateStatementsAndLetters) Then
             mCollateStatementsAndLetters = mDelStage.CollateStatementsAndLetters
         End If
-        If mbAmountCalculationType Is Nothing OrElse mbAmountCalculationType Is DBNull.Value Then
+        If InheritsFromStage(mbAmountCalculationType) Then
             mbAmountCalculationType = mDelStage.AmountCalculationType
         End If
-        If mbAdvanceIf Is Nothing OrElse mbAdvanceIf Is DBNull.Value Then
+        If InheritsFromStage(mbAdvanceIf) Then
             mbAdvanceIf = mDelStage.AdvanceIf
         End If
-        If mAdvanceMinimumAmount Is Nothing OrElse mAdvanceMinimumAmount Is DBNull.Value Then
+        If InheritsFromStage(mAdvanceMinimumAmount) Then
             mAdvanceMinimumAmount = mDelStage.AdvanceMinimumAmount
         End If
-        If mbRepeatIf Is Nothing OrElse mbRepeatIf Is DBNull.Value Then
+        If InheritsFromStage(mbRepeatIf) Then
             mbRepeatIf = mDelStage.RepeatIf
         End If
-        If mRepeatMinimumAmount Is Nothing OrElse mRepeatMinimumAmount Is DBNull.Value Then
+        If InheritsFromStage(mRepeatMinimumAmount) Then
             mRepeatMinimumAmount = mDelStage.RepeatMinimumAmount
         End If
-        If mbNoActionIf Is Nothing OrElse mbNoActionIf Is DBNull.Value Then
+        If InheritsFromStage(mbNoActionIf) Then
             mbNoActionIf = mDelStage.NoActionIf
         End If
-        If mNoActionMinimumAmount Is Nothing OrElse mNoActionMinimumAmount Is DBNull.Value Then
+        If InheritsFromStage(mNoActionMinimumAmount) Then
             mNoActionMinimumAmount = mDelStage.NoActionMinimumAmount
         End If
         If Not mMailingType.HasValue Then
