@@ -230,80 +230,77 @@ Partial Public Class CommonFunctions
       Try
          Dim email As EmailFactory.Email = LocalEmailSetting()
          Dim eSettings As EmailFactory.Email.Setting
-         Dim sClient As SmtpClient = New SmtpClient
-         ' enables ssl setting
-         If email.SSLSetting Then sClient.EnableSsl = True
-         ' This sets the TLS choice for the whole process, not only for this client, so every
-         ' later connection in the application uses it.
-         System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.SystemDefault
-         ' sets port number if specified
-         If email.PortNumber <> "" Then
-            Dim prt As String = email.PortNumber.Trim()
-            ' Port 25 is left unset because it is already the default port of SmtpClient.
-            If prt <> "25" Then
-               sClient.Port = xNullFunctions.iNull(prt, 0, True)
-            End If
-         End If
-         ' sets user authentication
-         If email.RequiresAuth Then
-            Dim nc As Net.NetworkCredential = New System.Net.NetworkCredential
-            sClient.UseDefaultCredentials = False
-            sClient.Credentials = New System.Net.NetworkCredential(email.UserName, email.Password)
-            ' sets return address
-            For Each eSettings In email.Settings
-               ' The From address is replaced by the configured one only when authentication is
-               ' required; otherwise the caller's address is used as given.
-               If eSettings.Type = EmailFactory.Email.Setting.EmailSettingTypes.Alert Then
-                  If eSettings.FromAddress <> fromAddress Then
-                     ' if not the same as the fromAddress, assume it should be
-                     ' set to the value from the utility's email setting
-                     fromAddress = eSettings.FromAddress
-                  End If
+         Using sClient As New SmtpClient
+            ' enables ssl setting
+            If email.SSLSetting Then sClient.EnableSsl = True
+            ' This sets the TLS choice for the whole process, not only for this client, so every
+            ' later connection in the application uses it.
+            System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.SystemDefault
+            ' sets port number if specified
+            If email.PortNumber <> "" Then
+               Dim prt As String = email.PortNumber.Trim()
+               ' Port 25 is left unset because it is already the default port of SmtpClient.
+               If prt <> "25" Then
+                  sClient.Port = xNullFunctions.iNull(prt, 0, True)
                End If
-            Next
-         End If
-         sClient.Host = email.SMTPServer
-         ' sends mail based on settings
-         For Each recp As String In recipients
-            Dim Msg As MailMessage = New MailMessage
-            Msg.To.Add(recp)
-            For Each ccP As String In cc
-               Msg.CC.Add(ccP)
-            Next
-            Msg.From = New MailAddress(fromAddress, IIf(DisplayAs <> "", DisplayAs, fromAddress))
-            If ReplyTo <> "" Then
-               Msg.ReplyToList.Add(ReplyTo)
             End If
-            Msg.Subject = subject
-            Msg.Body = body
-            Msg.IsBodyHtml = False
-            Msg.Attachments.Clear()
-            For Each att As String In attachments
-               ' Each entry is a file path that is opened here; a missing file throws and the
-               ' outer handler returns False.
-               Msg.Attachments.Add(New Attachment(att))
-            Next
-            ' The read-receipt header needs a reply-to address, so ReturnReceipt has no effect
-            ' when ReplyTo is empty.
-            If ReturnReceipt AndAlso
-               Msg.ReplyToList.Count > 0 Then
-               Dim ma As MailAddress = Msg.ReplyToList(0)
-               Msg.Headers.Add("Disposition-Notification-To", ma.Address)
+            ' sets user authentication
+            If email.RequiresAuth Then
+               Dim nc As Net.NetworkCredential = New System.Net.NetworkCredential
+               sClient.UseDefaultCredentials = False
+               sClient.Credentials = New System.Net.NetworkCredential(email.UserName, email.Password)
+               ' sets return address
+               For Each eSettings In email.Settings
+                  ' The From address is replaced by the configured one only when authentication is
+                  ' required; otherwise the caller's address is used as given.
+                  If eSettings.Type = EmailFactory.Email.Setting.EmailSettingTypes.Alert Then
+                     If eSettings.FromAddress <> fromAddress Then
+                        ' if not the same as the fromAddress, assume it should be
+                        ' set to the value from the utility's email setting
+                        fromAddress = eSettings.FromAddress
+                     End If
+                  End If
+               Next
             End If
-            Try
-               sClient.Send(Msg)
-            Catch subEx As Exception
-               eMsg = subEx.Message
-               Msg.Dispose()
-               sClient.Dispose()
-               ' The first failed send stops the loop, so recipients earlier in the list have
-               ' already been sent their message.
-               Return False
-            End Try
-            Msg.Dispose()
-            Msg = Nothing
-         Next
-         sClient.Dispose()
+            sClient.Host = email.SMTPServer
+            ' sends mail based on settings
+            For Each recp As String In recipients
+               Using Msg As New MailMessage
+                  Msg.To.Add(recp)
+                  For Each ccP As String In cc
+                     Msg.CC.Add(ccP)
+                  Next
+                  Msg.From = New MailAddress(fromAddress, IIf(DisplayAs <> "", DisplayAs, fromAddress))
+                  If ReplyTo <> "" Then
+                     Msg.ReplyToList.Add(ReplyTo)
+                  End If
+                  Msg.Subject = subject
+                  Msg.Body = body
+                  Msg.IsBodyHtml = False
+                  Msg.Attachments.Clear()
+                  For Each att As String In attachments
+                     ' Each entry is a file path that is opened here; a missing file throws and the
+                     ' outer handler returns False.
+                     Msg.Attachments.Add(New Attachment(att))
+                  Next
+                  ' The read-receipt header needs a reply-to address, so ReturnReceipt has no effect
+                  ' when ReplyTo is empty.
+                  If ReturnReceipt AndAlso
+                     Msg.ReplyToList.Count > 0 Then
+                     Dim ma As MailAddress = Msg.ReplyToList(0)
+                     Msg.Headers.Add("Disposition-Notification-To", ma.Address)
+                  End If
+                  Try
+                     sClient.Send(Msg)
+                  Catch subEx As Exception
+                     eMsg = subEx.Message
+                     ' The first failed send stops the loop, so recipients earlier in the list have
+                     ' already been sent their message.
+                     Return False
+                  End Try
+               End Using
+            Next
+         End Using
       Catch ex As Exception
          eMsg = ex.Message
          Return False
