@@ -197,7 +197,7 @@ Partial Public Class PrintEngine
                                         picturePrefix = "{" & IIf(Not iscontainedWithinATable, "\trowd\trql\cellx" & CStr(pictureWidth * 15) & "\intbl\itap1", "") & "\intbl\itap2{\pict\picscalex100\picscaley100\picw" & (pictureWidth * 15) & "\pich" & (pictureheight * 15) & "\picwgoal" & (pictureWidth * 15) & "\pichgoal" & (pictureheight * 15) & "\jpegblip"
 
 
-                                        picturepostfix = "}{\nestcell{\nonesttables\par}\pard}{\*\nesttableprops \trowd\trqc\cellx" & (pictureWidth * 15) & "\nestrow}\intbl\itap2\qc{\fs12{" & P.Caption.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}") & "}}" & "{\nestcell{\nonesttables\par}\pard}{\*\nesttableprops \trowd\trqc\cellx" & (pictureWidth * 15) & "\nestrow}" & IIf(Not iscontainedWithinATable, "\intbl\itap1\cell\row\pard\itap0", "") & "}"
+                                        picturepostfix = "}{\nestcell{\nonesttables\par}\pard}{\*\nesttableprops \trowd\trqc\cellx" & (pictureWidth * 15) & "\nestrow}\intbl\itap2\qc{\fs12{" & RtfText(P.Caption) & "}}" & "{\nestcell{\nonesttables\par}\pard}{\*\nesttableprops \trowd\trqc\cellx" & (pictureWidth * 15) & "\nestrow}" & IIf(Not iscontainedWithinATable, "\intbl\itap1\cell\row\pard\itap0", "") & "}"
 
 
                                     Else

@@ -157,6 +157,14 @@ Partial Public Class PrintEngine
     End Function
 
     ''' <summary>
+    ''' Plain text made safe to place inside RTF: backslashes and braces are escaped, so a picture
+    ''' caption such as "Fence {north}" prints as written and cannot break the group around it.
+    ''' </summary>
+    Private Shared Function RtfText(ByVal text As String) As String
+        Return text.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}")
+    End Function
+
+    ''' <summary>
     ''' This is an ordinal, case-sensitive search over the builder's characters, so the text is not
     ''' copied into a String.
     ''' </summary>

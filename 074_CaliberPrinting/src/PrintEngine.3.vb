@@ -264,7 +264,7 @@ Partial Public Class PrintEngine
                                                         ' second row at \fs12. When the field code is
                                                         ' already in a table, no outer row is opened.
                                                         openPicTag = "{" & IIf(isFieldCodeInsideTable = False, "\trowd\trql\cellx" & maxWidth * 15 & "\intbl\itap1", "") & "\intbl\itap2{\pict\picscalex100\picscaley100\picw" & maxWidth * 15 & "\pich" & maxHeight * 15 & "\picwgoal" & maxWidth * 15 & "\pichgoal" & maxHeight * 15 & "\jpegblip"
-                                                        closePicTag = "}{\nestcell{\nonesttables\par}\pard}{\*\nesttableprops \trowd\trqc\cellx" & maxWidth * 15 & "\nestrow}\intbl\itap2\qc{\fs12{" & pic.Caption.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}") & "}}{\nestcell{\nonesttables\par}\pard}{\*\nesttableprops \trowd\trqc\cellx" & maxWidth * 15 & "\nestrow}" &
+                                                        closePicTag = "}{\nestcell{\nonesttables\par}\pard}{\*\nesttableprops \trowd\trqc\cellx" & maxWidth * 15 & "\nestrow}\intbl\itap2\qc{\fs12{" & RtfText(pic.Caption) & "}}{\nestcell{\nonesttables\par}\pard}{\*\nesttableprops \trowd\trqc\cellx" & maxWidth * 15 & "\nestrow}" &
                                                             IIf(isFieldCodeInsideTable = False, "\intbl\itap1\cell\row\pard\itap0", "") & "}"
                                                     Else
                                                         ' Without a caption the picture is placed inline,

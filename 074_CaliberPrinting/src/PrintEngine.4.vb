@@ -229,7 +229,7 @@ Partial Public Class PrintEngine
                                                 ' one-cell outer row at level 1 is opened here and
                                                 ' closed in picEndDetails.
                                                 pictureDetails = "{" & IIf(isFieldCodeInsideATable = False, "\trowd\trql\cellx" & CStr(width * 15) & "\intbl\itap1", "") & "\intbl\itap2{\pict\picscalex100\picscaley100\picw" & width * 15 & "\pich" & height * 15 & "\picwgoal" & width * 15 & "\pichgoal" & height * 15 & "\jpegblip"
-                                                picEndDetails = "}{\nestcell{\nonesttables\par}\pard}{\*\nesttableprops \trowd\trqc\cellx" & CStr(width * 15) & "\nestrow}\intbl\itap2\qc{\fs12{" & pic.Caption.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}") & "}}" & "{\nestcell{\nonesttables\par}\pard}{\*\nesttableprops \trowd\trqc\cellx" & CStr(width * 15) & "\nestrow}" & IIf(isFieldCodeInsideATable = False, "\intbl\itap1\cell\row\pard\itap0", "") & "}"
+                                                picEndDetails = "}{\nestcell{\nonesttables\par}\pard}{\*\nesttableprops \trowd\trqc\cellx" & CStr(width * 15) & "\nestrow}\intbl\itap2\qc{\fs12{" & RtfText(pic.Caption) & "}}" & "{\nestcell{\nonesttables\par}\pard}{\*\nesttableprops \trowd\trqc\cellx" & CStr(width * 15) & "\nestrow}" & IIf(isFieldCodeInsideATable = False, "\intbl\itap1\cell\row\pard\itap0", "") & "}"
                                             Else
                                                 pictureDetails = "{\pict\picscalex100\picscaley100\picw" & CStr(width * 15) & "\pich" & CStr(height * 15) & "\picwgoal" & CStr(width * 15) & "\pichgoal" & CStr(height * 15) & "\jpegblip"
                                                 picEndDetails = "}"

@@ -354,7 +354,7 @@ Partial Public Class PrintEngine
                                     ' caption go into a nested table, and an outer row is opened
                                     ' only when the field is not already inside a table.
                                     tblStart = "{" & IIf(isInsideTable = False, "\trowd\trql\cellx" & (nWidth * 15) & "\intbl\itap1", "") & "\intbl\itap2{\pict\picscalex100\picscaley100\picw" & (nWidth * 15) & "\pich" & (nHeight * 15) & "\picwgoal" & (nWidth * 15) & "\pichgoal" & (nHeight * 15) & "\jpegblip"
-                                    tblEnd = "}{\nestcell{\nonesttables\par}\pard}{\*\nesttableprops \trowd\trqc\cellx" & (nWidth * 15) & "\nestrow}\intbl\itap2\qc{\fs12{" & p.Caption.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}") & "}}{\nestcell{\nonesttables\par}\pard}{\*\nesttableprops \trowd\trqc\cellx" & (nWidth * 15) & "\nestrow}" & IIf(isInsideTable = False, "\intbl\itap1\cell\row\pard\itap0", "") & "}"
+                                    tblEnd = "}{\nestcell{\nonesttables\par}\pard}{\*\nesttableprops \trowd\trqc\cellx" & (nWidth * 15) & "\nestrow}\intbl\itap2\qc{\fs12{" & RtfText(p.Caption) & "}}{\nestcell{\nonesttables\par}\pard}{\*\nesttableprops \trowd\trqc\cellx" & (nWidth * 15) & "\nestrow}" & IIf(isInsideTable = False, "\intbl\itap1\cell\row\pard\itap0", "") & "}"
                                 Else
                                     tblStart = "{\pict\picscalex100\picscaley100\picw" & (nWidth * 15) & "\pich" & (nHeight * 15) & "\picwgoal" & (nWidth * 15) & "\pichgoal" & (nHeight * 15) & "\jpegblip"
                                     tblEnd = "}"

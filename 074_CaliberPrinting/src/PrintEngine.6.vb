@@ -316,7 +316,7 @@ Partial Public Class PrintEngine
                                                     Caption = "{" & IIf(bFCinsideTable = False, "\trowd\trql\cellx" & (PICT_X * 15) & "\intbl\itap1", "") & "\intbl\itap2{\pict\picscalex100\picscaley100\picw" & (PICT_X * 15) & "\pich" & (PICT_Y * 15) & "\picwgoal" & PICT_X * 15 & "\pichgoal" & PICT_Y * 15 & "\jpegblip"
                                                     PicEnd = "}{\nestcell{\nonesttables\par}\pard}{\*\nesttableprops " &
                                                                 "\trowd\trqc\cellx" & PICT_X * 15 & "\nestrow}" &
-                                                                "\intbl\itap2\qc{\fs12{" & P.Caption.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}") & "}}{\nestcell{\nonesttables\par}\pard}{\*\nesttableprops " &
+                                                                "\intbl\itap2\qc{\fs12{" & RtfText(P.Caption) & "}}{\nestcell{\nonesttables\par}\pard}{\*\nesttableprops " &
                                                                 "\trowd\trqc\cellx" & PICT_X * 15 & "\nestrow}" & IIf(bFCinsideTable = False, "\intbl\itap1\cell\row\pard\itap0", "") & "}"
                                                 Else
                                                     Caption = "{\pict\picscalex100\picscaley100\picw" & (PICT_X * 15) & "\pich" & (PICT_Y * 15) & "\picwgoal" & (PICT_X * 15) & "\pichgoal" & (PICT_Y * 15) & "\jpegblip"

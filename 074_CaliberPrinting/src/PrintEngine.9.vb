@@ -237,7 +237,7 @@ Partial Public Class PrintEngine
                                       ) & "\intbl\itap2{\pict\picscalex100\picscaley100\picw" & picWidth * 15 & "\pich" & picHeight * 15 & "\picwgoal" & picWidth * 15 & "\pichgoal" & picHeight * 15 & "\jpegblip"
                                     strFormatEnd = "}{\nestcell{\nonesttables\par}\pard}{\*\nesttableprops \trowd\trqc\cellx" & picWidth * 15 & "\nestrow}" &
                                            "\intbl\itap2\qc" &
-                                           "{\fs12{" & Picture.Caption.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}") & "}}" &
+                                           "{\fs12{" & RtfText(Picture.Caption) & "}}" &
                                                 "{\nestcell{\nonesttables\par}\pard}{\*\nesttableprops \trowd\trqc\cellx" & picWidth * 15 & "\nestrow}" &
                                                IIf(
                                                     Not IsInsideTable,
