@@ -187,9 +187,9 @@ Partial Public Class PrintEngine
                                          gUsr.RefID, DT)
 
                     End If
+                    ' The template name is recorded on the step before the load result is checked.
+                    [aS].TemplateName = T.Name
                 End If
-                ' The template name is recorded on the step before the load result is checked.
-                If T IsNot Nothing Then [aS].TemplateName = T.Name
 
                 If Not LoadedTemplate Then
                     If (eMsg = "") Then
