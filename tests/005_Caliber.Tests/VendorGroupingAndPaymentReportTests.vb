@@ -19,23 +19,13 @@ Public Class VendorGroupingAndPaymentReportTests
         GetType(AP___Vendor_Management.ucVendorInfo).Assembly.GetType("AP___Vendor_Management.Globals").GetProperty("DT").SetValue(Nothing, mDB.Data)
     End Sub
 
-    Private Sub Execute(sql As String, ParamArray values As Object())
-        Using cn As New OleDb.OleDbConnection(mDB.Data.ConnectionString), cmd As New OleDb.OleDbCommand(sql, cn)
-            For Each v As Object In values
-                cmd.Parameters.AddWithValue("?", v)
-            Next
-            cn.Open()
-            cmd.ExecuteNonQuery()
-        End Using
-    End Sub
-
     ' Two locations of one business, entered with the same "doing business as" name, are listed
     ' under one heading when the list is grouped by vendor name, each location beneath it.
     <Fact>
     Public Sub GroupedVendorList_PutsLocationsSharingADbaUnderOneHeading()
-        Execute("INSERT INTO Vendors (CompanyName, DBA, Location, VendorCode) VALUES (?, ?, ?, ?), (?, ?, ?, ?)",
-                "Oak Tree Care North LLC", "Oak Tree Care", "North", "OAKN",
-                "Oak Tree Care South LLC", "Oak Tree Care", "South", "OAKS")
+        mDB.Read("INSERT INTO Vendors (CompanyName, DBA, Location, VendorCode) VALUES (?, ?, ?, ?), (?, ?, ?, ?)",
+                 "Oak Tree Care North LLC", "Oak Tree Care", "North", "OAKN",
+                 "Oak Tree Care South LLC", "Oak Tree Care", "South", "OAKS")
         Sta.Run(Sub()
                     Using f As New AP___Vendor_Management.frmDXMain(0, SharedObjects.Globals.gUsr, False)
                         f.Show()
