@@ -362,16 +362,17 @@ Partial Public Class frmDXMain
 
             For Each vend As Vendor In aVendors
                 Dim node As DevExpress.XtraTreeList.Nodes.TreeListNode = Nothing
+                ' The parent caption uses DBA when it is non-empty and CompanyName otherwise.
+                Dim parentCaption As Object = IIf(vend.DBA <> "", vend.DBA, vend.CompanyName)
 
                 ' A parent node is created only when no node shows this parent caption in the tree's
                 ' one column (CompanyDisplayName). Later vendors with the same caption attach to the
                 ' existing parent.
-                node = tvMain.FindNodeByFieldValue("CompanyDisplayName", IIf(vend.DBA <> "", vend.DBA, vend.CompanyName))
+                node = tvMain.FindNodeByFieldValue("CompanyDisplayName", parentCaption)
 
                 If node Is Nothing Then
-                    ' The parent caption uses DBA when it is non-empty and CompanyName otherwise.
                     ' The child caption uses Location, falling back to CompanyName.
-                    node = TreeListAppendNode_THREADSAFE(tvMain, IIf(vend.DBA <> "", vend.DBA, vend.CompanyName), Nothing)
+                    node = TreeListAppendNode_THREADSAFE(tvMain, parentCaption, Nothing)
                 End If
 
                 Dim newNode As DevExpress.XtraTreeList.Nodes.TreeListNode = TreeListAppendNode_THREADSAFE(tvMain, IIf(vend.Location <> "", vend.Location, vend.CompanyName), node)
