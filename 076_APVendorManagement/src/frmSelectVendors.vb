@@ -112,44 +112,40 @@ Public Class frmSelectVendors
 
             Params(i) = BuildParam.BuildParam(OleDb.OleDbType.LongVarChar, sWhereClause, "@wc", ParameterDirection.Input, 0)
             Dim sSh As String = "EXEC LoadVendorsForXML " & xNullFunctions.sNull(sWhereClause, 1, True)
-            If Globals.DT.ExecuteSPFill("LoadVendorsForXML", Params, "V", ds1, sErr) Then
-                If ds1.Tables("V") IsNot Nothing And ds1.Tables("V1") IsNot Nothing Then
-                    ' Table names become the element names in the exported XML.
-                    ds1.Tables("V").TableName = "Vendor"
-                    ds1.Tables("V1").TableName = "VendorContact"
-                    ds1.Tables("V2").TableName = "VendorActivities"
+            If Globals.DT.ExecuteSPFill("LoadVendorsForXML", Params, "V", ds1, sErr) _
+                AndAlso ds1.Tables("V") IsNot Nothing AndAlso ds1.Tables("V1") IsNot Nothing Then
+                ' Table names become the element names in the exported XML.
+                ds1.Tables("V").TableName = "Vendor"
+                ds1.Tables("V1").TableName = "VendorContact"
+                ds1.Tables("V2").TableName = "VendorActivities"
+                ds1.AcceptChanges()
+                ' Setting a primary key throws if that column holds duplicate values.
+                ds1.Tables("Vendor").PrimaryKey = New DataColumn() {ds1.Tables("Vendor").Columns("VendorID")}
+                ds1.Tables("VendorContact").PrimaryKey = New DataColumn() {ds1.Tables("VendorContact").Columns("VContactID")}
+                ds1.Tables("VendorActivities").PrimaryKey = New DataColumn() {ds1.Tables("VendorActivities").Columns("VendorID"), ds1.Tables("VendorActivities").Columns("VendorTypeID")}
+                Dim dr1 As DataRelation
+                Dim d2 As DataColumn, d3 As DataColumn
+                d2 = ds1.Tables("Vendor").Columns("VendorID")
+                d3 = ds1.Tables("VendorContact").Columns("VendorID")
+                dr1 = New DataRelation("VendorContactParent", d2, d3)
+                ' If adding the relation fails, for example because a child VendorID has no
+                ' vendor row, the error is dropped and that table's rows are left un-nested.
+                Try
+                    ' Nesting places each child row inside its vendor's element in the
+                    ' dataset's XML.
+                    dr1.Nested = True
+                    ds1.Relations.Add(dr1)
                     ds1.AcceptChanges()
-                    ' Setting a primary key throws if that column holds duplicate values.
-                    ds1.Tables("Vendor").PrimaryKey = New DataColumn() {ds1.Tables("Vendor").Columns("VendorID")}
-                    ds1.Tables("VendorContact").PrimaryKey = New DataColumn() {ds1.Tables("VendorContact").Columns("VContactID")}
-                    ds1.Tables("VendorActivities").PrimaryKey = New DataColumn() {ds1.Tables("VendorActivities").Columns("VendorID"), ds1.Tables("VendorActivities").Columns("VendorTypeID")}
-                    Dim dr1 As DataRelation
-                    Dim d2 As DataColumn, d3 As DataColumn
-                    d2 = ds1.Tables("Vendor").Columns("VendorID")
-                    d3 = ds1.Tables("VendorContact").Columns("VendorID")
-                    dr1 = New DataRelation("VendorContactParent", d2, d3)
-                    ' If adding the relation fails, for example because a child VendorID has no
-                    ' vendor row, the error is dropped and that table's rows are left un-nested.
-                    Try
-                        ' Nesting places each child row inside its vendor's element in the
-                        ' dataset's XML.
-                        dr1.Nested = True
-                        ds1.Relations.Add(dr1)
-                        ds1.AcceptChanges()
-                    Catch ex As Exception
-                    End Try
-                    d3 = ds1.Tables("VendorActivities").Columns("VendorID")
-                    dr1 = New DataRelation("VendorActivityParent", d2, d3)
-                    Try
-                        dr1.Nested = True
-                        ds1.Relations.Add(dr1)
-                        ds1.AcceptChanges()
-                    Catch ex As Exception
-                    End Try
-                Else
-                    MsgBox("An error occurred while downloading vendor information." & IIf(sErr <> "", "  The error message was:  " & sErr, ""), MsgBoxStyle.Exclamation, "Vendor Download Error")
-                    Exit Sub
-                End If
+                Catch ex As Exception
+                End Try
+                d3 = ds1.Tables("VendorActivities").Columns("VendorID")
+                dr1 = New DataRelation("VendorActivityParent", d2, d3)
+                Try
+                    dr1.Nested = True
+                    ds1.Relations.Add(dr1)
+                    ds1.AcceptChanges()
+                Catch ex As Exception
+                End Try
             Else
                 MsgBox("An error occurred while downloading vendor information." & IIf(sErr <> "", "  The error message was:  " & sErr, ""), MsgBoxStyle.Exclamation, "Vendor Download Error")
                 Exit Sub
