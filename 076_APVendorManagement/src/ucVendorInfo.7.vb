@@ -279,7 +279,8 @@ Partial Public Class ucVendorInfo
             Dim contactForm As New frmVendorContact
 
             ' The "*" prefix is stripped so the dialog shows the bare name.
-            contactForm.txtName.Text = IIf(contact.Name.StartsWith("*"), contact.Name.Substring(1), contact.Name)
+            Dim sShownName As String = If(contact.Name.StartsWith("*"), contact.Name.Substring(1), contact.Name)
+            contactForm.txtName.Text = sShownName
             contactForm.txtTitle.Text = contact.Title
             contactForm.txtPhone.Text = contact.Phone
             contactForm.txtMobile.Text = contact.Mobile
@@ -290,7 +291,7 @@ Partial Public Class ucVendorInfo
             contactForm.chkIsPrimary.Checked = contact.IsPrimary
 
             If contactForm.ShowDialog() = DialogResult.OK Then
-                Dim bDirty As Boolean = (If(contact.Name.StartsWith("*"), contact.Name.Substring(1), contact.Name) <> contactForm.txtName.Text Or contact.Title <> contactForm.txtTitle.Text Or contact.Phone <> contactForm.txtPhone.Text Or contact.Mobile <> contactForm.txtMobile.Text Or contact.Fax <> contactForm.txtFax.Text Or contact.Email <> contactForm.txtEmail.Text Or contact.Username <> contactForm.txtUserID.Text Or contact.Password <> contactForm.txtPassword.Text Or contact.IsPrimary <> contactForm.chkIsPrimary.Checked)
+                Dim bDirty As Boolean = (sShownName <> contactForm.txtName.Text Or contact.Title <> contactForm.txtTitle.Text Or contact.Phone <> contactForm.txtPhone.Text Or contact.Mobile <> contactForm.txtMobile.Text Or contact.Fax <> contactForm.txtFax.Text Or contact.Email <> contactForm.txtEmail.Text Or contact.Username <> contactForm.txtUserID.Text Or contact.Password <> contactForm.txtPassword.Text Or contact.IsPrimary <> contactForm.chkIsPrimary.Checked)
                 Dim bPrimaryChanged As Boolean = (contact.IsPrimary <> contactForm.chkIsPrimary.Checked)
                 If bDirty Then
                     contact.Name = contactForm.txtName.Text
