@@ -35,10 +35,9 @@ Public Class frmEditDocument
                 curDoc.DocPath = ofd.FileName
                 ' report.v2.docx gives docx; with no dot in the file name it is empty.
                 curDoc.Extension = IO.Path.GetExtension(curDoc.DocPath).TrimStart("."c)
-                ' Copies the typed title into curDoc before uploading; the OK it sets is cleared
-                ' until the upload succeeds, so a failed upload leaves the dialog open.
-                btnSave.PerformClick()
-                Me.DialogResult = Windows.Forms.DialogResult.None
+                ' The typed title goes into curDoc before uploading. OK is set only once the
+                ' upload succeeds, so a failed upload leaves the dialog open.
+                curDoc.DocTitle = txtDocTitle.Text
                 upload = curDoc.UploadFile(New CaliberData.ConnectionParameters(DT.ConnectionString, DT.URL, DT.ConnectionType, gUsr), ofd.FileName, err, True)
 
                 If upload = True Then
