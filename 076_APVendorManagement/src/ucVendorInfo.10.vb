@@ -346,13 +346,9 @@ Partial Public Class ucVendorInfo
         Dim sBankAcctNum As String = ""
         Dim sError As String = ""
 
-        Try
-            ' Any error is raised to the caller instead of returning an empty account number.
-            sSQL = "EXEC GetBankAccountNumber " & xNullFunctions.iNull(AccountID, 1, True)
-            DT.SelectScalarString(sSQL, sBankAcctNum, sError)
-        Catch ex As Exception
-            sError = ex.Message
-        End Try
+        ' Any error is raised to the caller instead of returning an empty account number.
+        sSQL = "EXEC GetBankAccountNumber " & xNullFunctions.iNull(AccountID, 1, True)
+        DT.SelectScalarString(sSQL, sBankAcctNum, sError)
 
         If sError <> "" Then
             Throw New Exception(sError)
