@@ -500,23 +500,18 @@ Public Class Employee
         Dim ds As DataSet = New DataSet
         Dim sSQL As String = ""
         mAssignedCostCenters.Clear()
-        Try
 
-            sSQL = "SELECT * FROM LinkUserToCostCenter WHERE EmployeeID = " & xNullFunctions.iNull(mEmployeeID, 1, True)
+        sSQL = "SELECT * FROM LinkUserToCostCenter WHERE EmployeeID = " & xNullFunctions.iNull(mEmployeeID, 1, True)
 
-            If DT.SelectFill(sSQL, "CC", ds, sError) = True Then
-                For Each dr As DataRow In ds.Tables("CC").Rows
+        If DT.SelectFill(sSQL, "CC", ds, sError) = True Then
+            For Each dr As DataRow In ds.Tables("CC").Rows
 
-                    mAssignedCostCenters.Add(xNullFunctions.iNull(dr("CostCenterID"), 0, True))
+                mAssignedCostCenters.Add(xNullFunctions.iNull(dr("CostCenterID"), 0, True))
 
-                Next
-            Else
-                Throw New Exception(sError)
-            End If
-
-        Catch ex As Exception
-            Throw
-        End Try
+            Next
+        Else
+            Throw New Exception(sError)
+        End If
 
     End Sub
 
