@@ -432,17 +432,13 @@ Public MustInherit Class ReportBaseXXX
         ' When the report was streamed to disk through AddHTML, its text is read back here so
         ' it can be saved. A failed read is passed on, so SaveReport returns False.
         If mFilePath <> "" And mHTML = "" Then
-            Try
-                Dim f As New IO.FileStream(mFilePath, IO.FileMode.Open)
-                Dim sr As New IO.StreamReader(f)
-                mHTML = sr.ReadToEnd()
-                sr.Close()
-                f.Close()
-                sr.Dispose()
-                f.Dispose()
-            Catch ex As Exception
-                Throw
-            End Try
+            Dim f As New IO.FileStream(mFilePath, IO.FileMode.Open)
+            Dim sr As New IO.StreamReader(f)
+            mHTML = sr.ReadToEnd()
+            sr.Close()
+            f.Close()
+            sr.Dispose()
+            f.Dispose()
         End If
         ' OLE DB passes parameters by position, not by name, so this order must match the
         ' SaveReport procedure's parameter order.
