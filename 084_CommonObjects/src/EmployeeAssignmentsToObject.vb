@@ -273,7 +273,7 @@ Public Class EmployeeAssignmentsToObject
             If eID > 0 Then
                 tmpSQL = "EXEC LoadEmployee " & iNull(eID, 1, True)
                 ' When the query succeeds but returns no rows, the loop body never runs and the
-                ' contact fields are cleared after it.
+                ' contact fields are cleared below.
                 If DT.SelectFill(tmpSQL, "Employees", tmpDS, tmpMsg) Then
                     For Each dRow As DataRow In tmpDS.Tables("Employees").Rows
                         mEmployeeAddress1 = sNull(dRow!Address1, 0, True)
@@ -293,45 +293,21 @@ Public Class EmployeeAssignmentsToObject
                         ' Only the first returned row is used.
                         Exit Sub
                     Next
-                    mEmployeeAddress1 = ""
-                    mEmployeeAddress2 = ""
-                    mEmployeeCity = ""
-                    mEmployeeCountry = ""
-                    mEmployeeEmail = ""
-                    mEmployeeFax = ""
-                    mEmployeeName = ""
-                    mEmployeePhone = ""
-                    mEmployeeState = ""
-                    mEmployeeTitle = ""
-                    mEmployeeZip = ""
-                Else
-                    mEmployeeAddress1 = ""
-                    mEmployeeAddress2 = ""
-                    mEmployeeCity = ""
-                    mEmployeeCountry = ""
-                    mEmployeeEmail = ""
-                    mEmployeeFax = ""
-                    mEmployeeName = ""
-                    mEmployeePhone = ""
-                    mEmployeeState = ""
-                    mEmployeeTitle = ""
-                    mEmployeeZip = ""
-                    Exit Sub
                 End If
-
-            Else
-                mEmployeeAddress1 = ""
-                mEmployeeAddress2 = ""
-                mEmployeeCity = ""
-                mEmployeeCountry = ""
-                mEmployeeEmail = ""
-                mEmployeeFax = ""
-                mEmployeeName = ""
-                mEmployeePhone = ""
-                mEmployeeState = ""
-                mEmployeeTitle = ""
-                mEmployeeZip = ""
             End If
+
+            ' An ID of zero or less, a failed query or a query with no rows clears every field.
+            mEmployeeAddress1 = ""
+            mEmployeeAddress2 = ""
+            mEmployeeCity = ""
+            mEmployeeCountry = ""
+            mEmployeeEmail = ""
+            mEmployeeFax = ""
+            mEmployeeName = ""
+            mEmployeePhone = ""
+            mEmployeeState = ""
+            mEmployeeTitle = ""
+            mEmployeeZip = ""
         End Sub
 
 #End Region
