@@ -517,117 +517,17 @@ Public Class EmployeeAssignmentsToObject
     Public Function Save(ByVal RefID As Integer, ByRef eMsg As String) As Boolean
         Dim tmpMsg As String = ""
         Dim tmpOK As Boolean = True
-        Dim tmpSQL As String = ""
 
-        ' Each role is saved in its own Try block, so an exception on one role does not stop the
-        ' remaining roles from being attempted.
-        Try
-            eMsg = ""
-            ' The first argument is the AssignmentTypes value for this role and must stay in step
-            ' with the enumeration. The record ID comes from the RefID parameter rather than the
-            ' element, while the reference type comes from the element.
-            tmpSQL = "EXEC SaveEmployeeAssignment 0, " & iNull(mManager.RefType, 1, True) & ", " & iNull(RefID, 1, True) & ", " & iNull(mManager.ID, 1, True) & ", " & iNull(mManager.EmployeeID, 1, True) & ", " & iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
-            If Not DT.SelectScalarInteger(tmpSQL, mManager.ID, eMsg) OrElse eMsg <> "" Then
-                tmpOK = False
-                tmpMsg &= IIf(tmpMsg = "" OrElse eMsg = "", "", vbCrLf) & eMsg
-            End If
-        Catch ex As Exception
-            If tmpMsg = "" Then
-                tmpMsg = ex.Message
-            Else
-                tmpMsg &= vbCrLf & ex.Message
-            End If
-        End Try
-
-        Try
-            eMsg = ""
-            tmpSQL = "EXEC SaveEmployeeAssignment 1, " & iNull(mManagerAssistant.RefType, 1, True) & ", " & iNull(RefID, 1, True) & ", " & iNull(mManagerAssistant.ID, 1, True) & ", " & iNull(mManagerAssistant.EmployeeID, 1, True) & ", " & iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
-            If Not DT.SelectScalarInteger(tmpSQL, mManagerAssistant.ID, eMsg) OrElse eMsg <> "" Then
-                tmpOK = False
-                tmpMsg &= IIf(tmpMsg = "" OrElse eMsg = "", "", vbCrLf) & eMsg
-            End If
-        Catch ex As Exception
-            If tmpMsg = "" Then
-                tmpMsg = ex.Message
-            Else
-                tmpMsg &= vbCrLf & ex.Message
-            End If
-        End Try
-
-        Try
-            eMsg = ""
-            tmpSQL = "EXEC SaveEmployeeAssignment 2, " & iNull(mARContact.RefType, 1, True) & ", " & iNull(RefID, 1, True) & ", " & iNull(mARContact.ID, 1, True) & ", " & iNull(mARContact.EmployeeID, 1, True) & ", " & iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
-            If Not DT.SelectScalarInteger(tmpSQL, mARContact.ID, eMsg) OrElse eMsg <> "" Then
-                tmpOK = False
-                tmpMsg &= IIf(tmpMsg = "" OrElse eMsg = "", "", vbCrLf) & eMsg
-            End If
-        Catch ex As Exception
-            If tmpMsg = "" Then
-                tmpMsg = ex.Message
-            Else
-                tmpMsg &= vbCrLf & ex.Message
-            End If
-        End Try
-
-        Try
-            eMsg = ""
-            tmpSQL = "EXEC SaveEmployeeAssignment 3, " & iNull(mAPContact.RefType, 1, True) & ", " & iNull(RefID, 1, True) & ", " & iNull(mAPContact.ID, 1, True) & ", " & iNull(mAPContact.EmployeeID, 1, True) & ", " & iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
-            If Not DT.SelectScalarInteger(tmpSQL, mAPContact.ID, eMsg) OrElse eMsg <> "" Then
-                tmpOK = False
-                tmpMsg &= IIf(tmpMsg = "" OrElse eMsg = "", "", vbCrLf) & eMsg
-            End If
-        Catch ex As Exception
-            If tmpMsg = "" Then
-                tmpMsg = ex.Message
-            Else
-                tmpMsg &= vbCrLf & ex.Message
-            End If
-        End Try
-
-        Try
-            eMsg = ""
-            tmpSQL = "EXEC SaveEmployeeAssignment 4, " & iNull(mDelinquencyContact.RefType, 1, True) & ", " & iNull(RefID, 1, True) & ", " & iNull(mDelinquencyContact.ID, 1, True) & ", " & iNull(mDelinquencyContact.EmployeeID, 1, True) & ", " & iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
-            If Not DT.SelectScalarInteger(tmpSQL, mDelinquencyContact.ID, eMsg) OrElse eMsg <> "" Then
-                tmpOK = False
-                tmpMsg &= IIf(tmpMsg = "" OrElse eMsg = "", "", vbCrLf) & eMsg
-            End If
-        Catch ex As Exception
-            If tmpMsg = "" Then
-                tmpMsg = ex.Message
-            Else
-                tmpMsg &= vbCrLf & ex.Message
-            End If
-        End Try
-
-        Try
-            eMsg = ""
-            tmpSQL = "EXEC SaveEmployeeAssignment 5, " & iNull(mArchitecturalContact.RefType, 1, True) & ", " & iNull(RefID, 1, True) & ", " & iNull(mArchitecturalContact.ID, 1, True) & ", " & iNull(mArchitecturalContact.EmployeeID, 1, True) & ", " & iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
-            If Not DT.SelectScalarInteger(tmpSQL, mArchitecturalContact.ID, eMsg) OrElse eMsg <> "" Then
-                tmpOK = False
-                tmpMsg &= IIf(tmpMsg = "" OrElse eMsg = "", "", vbCrLf) & eMsg
-            End If
-        Catch ex As Exception
-            If tmpMsg = "" Then
-                tmpMsg = ex.Message
-            Else
-                tmpMsg &= vbCrLf & ex.Message
-            End If
-        End Try
-
-        Try
-            eMsg = ""
-            tmpSQL = "EXEC SaveEmployeeAssignment 6, " & iNull(mInspector.RefType, 1, True) & ", " & iNull(RefID, 1, True) & ", " & iNull(mInspector.ID, 1, True) & ", " & iNull(mInspector.EmployeeID, 1, True) & ", " & iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
-            If Not DT.SelectScalarInteger(tmpSQL, mInspector.ID, eMsg) OrElse eMsg <> "" Then
-                tmpOK = False
-                tmpMsg &= IIf(tmpMsg = "" OrElse eMsg = "", "", vbCrLf) & eMsg
-            End If
-        Catch ex As Exception
-            If tmpMsg = "" Then
-                tmpMsg = ex.Message
-            Else
-                tmpMsg &= vbCrLf & ex.Message
-            End If
-        End Try
+        ' Each role is saved on its own, so a failure on one role does not stop the remaining
+        ' roles from being attempted. The first argument is the AssignmentTypes value for the role
+        ' and must stay in step with the enumeration.
+        SaveAssignment(0, mManager, RefID, tmpMsg, tmpOK)
+        SaveAssignment(1, mManagerAssistant, RefID, tmpMsg, tmpOK)
+        SaveAssignment(2, mARContact, RefID, tmpMsg, tmpOK)
+        SaveAssignment(3, mAPContact, RefID, tmpMsg, tmpOK)
+        SaveAssignment(4, mDelinquencyContact, RefID, tmpMsg, tmpOK)
+        SaveAssignment(5, mArchitecturalContact, RefID, tmpMsg, tmpOK)
+        SaveAssignment(6, mInspector, RefID, tmpMsg, tmpOK)
 
         ' Messages reported by the calls and exception messages are gathered in tmpMsg and reach
         ' the caller here. The result is True exactly when none of the seven calls threw or
@@ -637,6 +537,30 @@ Public Class EmployeeAssignmentsToObject
         Return tmpOK AndAlso eMsg = ""
 
     End Function
+
+    ''' <summary>
+    ''' Saves one role as assignment type kind and stores the returned ID on the element. A
+    ''' failure the call reports clears ok; its message, or the message of an exception, is added
+    ''' to msgs on a new line.
+    ''' </summary>
+    Private Sub SaveAssignment(ByVal kind As Integer, ByVal role As EmployeeAssignmentsElement, ByVal RefID As Integer, ByRef msgs As String, ByRef ok As Boolean)
+        Dim eMsg As String = ""
+        Try
+            ' The record ID comes from the RefID parameter rather than the element, while the
+            ' reference type comes from the element.
+            Dim tmpSQL As String = "EXEC SaveEmployeeAssignment " & kind & ", " & iNull(role.RefType, 1, True) & ", " & iNull(RefID, 1, True) & ", " & iNull(role.ID, 1, True) & ", " & iNull(role.EmployeeID, 1, True) & ", " & iNull(SharedObjects.Globals.gUsr.RefID, 1, True)
+            If Not DT.SelectScalarInteger(tmpSQL, role.ID, eMsg) OrElse eMsg <> "" Then
+                ok = False
+                msgs &= IIf(msgs = "" OrElse eMsg = "", "", vbCrLf) & eMsg
+            End If
+        Catch ex As Exception
+            If msgs = "" Then
+                msgs = ex.Message
+            Else
+                msgs &= vbCrLf & ex.Message
+            End If
+        End Try
+    End Sub
 
     ''' <summary>
     ''' Builds a new set for the target record and copies only the employee IDs into it. Nothing is
