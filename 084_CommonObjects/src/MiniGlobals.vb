@@ -83,15 +83,10 @@ Public Class MiniGlobals
                             UserItemsPath = FBD.SelectedPath
                         End If
                     End Using
-                    If System.IO.Directory.Exists(UserItemsPath) Then
-                        ' The Caliber subfolder is created if needed, and the returned path ends
-                        ' with a backslash.
-                        If Not (IO.Directory.Exists(UserItemsPath & "\Caliber\")) Then System.IO.Directory.CreateDirectory(UserItemsPath & "\Caliber\")
-                        Return UserItemsPath & "\Caliber\"
-                    End If
-
-
-                Else
+                End If
+                If System.IO.Directory.Exists(UserItemsPath) Then
+                    ' The Caliber subfolder is created if needed, and the returned path ends
+                    ' with a backslash.
                     If Not (IO.Directory.Exists(UserItemsPath & "\Caliber\")) Then System.IO.Directory.CreateDirectory(UserItemsPath & "\Caliber\")
                     Return UserItemsPath & "\Caliber\"
                 End If
