@@ -364,39 +364,29 @@ Public MustInherit Class ReportBaseXXX
             Dim sSavePath As String = ""
 
             ' Excel 12.0 and later write .xlsx. Older versions get the legacy .xls format.
+            Dim saveFormat As Excel.XlFileFormat
             If x.Version = "12.0" Or x.Version = "14.0" Or xNullFunctions.iNull(x.Version) > 14 Then
                 mExcelExtension = ".xlsx"
-                ' This is cleared so a fresh name is built from ReportName for the workbook's
-                ' own extension, apart from the .htm name used above.
-                sFileName = ""
-                If Not GenerateUserFriendlyReportName(sReportDir, sFileName, mExcelExtension, 0, erMsg) Then
-                    sFileName = "report" & Date.Today.Day & Date.Today.Month & Date.Today.Year & Date.Now.Hour & Date.Now.Minute & Date.Now.Second & SharedObjects.Globals.gUsr.RefID
-                End If
-                sSavePath = sReportDir & sFileName & mExcelExtension
-                Try
-                    wsheet.SaveAs(sSavePath, Excel.XlFileFormat.xlOpenXMLWorkbook)
-                Catch ex As Exception
-                    w.Close(False)
-                    x.Quit()
-                    erMsg = ex.Message
-                    Return False
-                End Try
+                saveFormat = Excel.XlFileFormat.xlOpenXMLWorkbook
             Else
                 mExcelExtension = ".xls"
-                sFileName = ""
-                If Not GenerateUserFriendlyReportName(sReportDir, sFileName, mExcelExtension, 0, erMsg) Then
-                    sFileName = "report" & Date.Today.Day & Date.Today.Month & Date.Today.Year & Date.Now.Hour & Date.Now.Minute & Date.Now.Second & SharedObjects.Globals.gUsr.RefID
-                End If
-                sSavePath = sReportDir & sFileName & mExcelExtension
-                Try
-                    wsheet.SaveAs(sSavePath, Excel.XlFileFormat.xlExcel9795)
-                Catch ex As Exception
-                    w.Close(False)
-                    x.Quit()
-                    erMsg = ex.Message
-                    Return False
-                End Try
+                saveFormat = Excel.XlFileFormat.xlExcel9795
             End If
+            ' This is cleared so a fresh name is built from ReportName for the workbook's
+            ' own extension, apart from the .htm name used above.
+            sFileName = ""
+            If Not GenerateUserFriendlyReportName(sReportDir, sFileName, mExcelExtension, 0, erMsg) Then
+                sFileName = "report" & Date.Today.Day & Date.Today.Month & Date.Today.Year & Date.Now.Hour & Date.Now.Minute & Date.Now.Second & SharedObjects.Globals.gUsr.RefID
+            End If
+            sSavePath = sReportDir & sFileName & mExcelExtension
+            Try
+                wsheet.SaveAs(sSavePath, saveFormat)
+            Catch ex As Exception
+                w.Close(False)
+                x.Quit()
+                erMsg = ex.Message
+                Return False
+            End Try
 
             ' The workbook is closed before Quit so Excel can exit without a save prompt.
             w.Close()
