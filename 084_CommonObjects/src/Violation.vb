@@ -1317,7 +1317,7 @@ Public Class Violation
 
             ' Only a new violation takes the ID returned by the procedure. The children saved
             ' below are then linked to that ID.
-            If mViolationID <= 0 Then mViolationID = xNullFunctions.iNull(mParams(mParams.Length - 1).Value, 0, True)
+            If mViolationID <= 0 Then mViolationID = xNullFunctions.iNull(mParams(mParams.Length - If(mMonitoredReasonID > 0, 2, 1)).Value, 0, True)
 
 
             'Save Action
@@ -1691,8 +1691,8 @@ Public Class Violation
                                             ' Keeps the text up to the last '(' and appends the
                                             ' new violation number: 'Fine(X-1-7)' becomes 'Fine
                                             ' (Y-2-3)' when the new number is Y-2-3. An exception
-                                            ' in this block is swallowed, and the fine is still
-                                            ' copied below.
+                                            ' in this block is handled as a failed posting: the
+                                            ' user is asked whether to go on.
                                             aret.Description = tmpARTrans.Description.Substring(0, tmpARTrans.Description.LastIndexOf("(")) & " (" & v1.ViolationNumber & ")"
                                             aret.PostingDate = Microsoft.VisualBasic.Today
                                             aret.RefNumber = ""
@@ -1721,6 +1721,12 @@ Public Class Violation
                                                 End If
                                             End With
                                         Catch ex As Exception
+                                            eMsg = ex.Message
+                                            If MsgBox("Posting the Fine to AR failed. " & vbNewLine & vbNewLine &
+                                                      "The error message is:  " & eMsg & vbNewLine & vbNewLine &
+                                                      "Do you want to continue with the notification process?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Transaction Failed") = MsgBoxResult.No Then
+                                                Return False
+                                            End If
                                         End Try
 
                                         ' FineID 0 makes Save insert a new fine. Only the first
@@ -2237,10 +2243,10 @@ Public Class Violation
                                         .CostCenterID = iComplianceCostCenterID
                                         .PostingCode = oComplianceCode
                                         .PostingCodeID = oComplianceCode.ID
-                                        ' mKBCat and mKBItem are read as fields, not through KBCat
-                                        ' and KBItem, so those properties must have been read
-                                        ' before this call.
-                                        .Description = String.Format("{0} - {1} {2}", mKBCat.CategoryName, mKBItem.ItemName, mViolationNumber)
+                                        ' The category and item are read through KBCat and
+                                        ' KBItem, which load them when they have not been read
+                                        ' yet.
+                                        .Description = String.Format("{0} - {1} {2}", KBCat.CategoryName, KBItem.ItemName, mViolationNumber)
                                         .PostingDate = dtActionDate
                                         .RefNumber = ""
                                         .Source = 0
@@ -2253,7 +2259,7 @@ Public Class Violation
                                     With oTransactionProcess
                                         .ARTransactions.Add(oARTransaction)
                                         .Amount = mNextStage.FineAmount
-                                        .Description = mKBCat.CategoryName & " - " & mKBItem.ItemName & " (" & mViolationNumber & ")"
+                                        .Description = KBCat.CategoryName & " - " & KBItem.ItemName & " (" & mViolationNumber & ")"
                                         .PostingCode = oComplianceCode
                                         .PostingDate = dtActionDate
                                         .Source = 0
@@ -2268,6 +2274,8 @@ Public Class Violation
                                         bPostFine = False
                                     End If
                                 Catch ex As Exception
+                                    LogError("Fine not posted: " & ex.Message)
+                                    bPostFine = False
                                 End Try
                             Else
                                 bPostFine = False
@@ -2434,7 +2442,7 @@ Public Class Violation
 
                             'COMPLIANCE T-ACCT CHECK
                             Dim iComplianceTAcct As Integer = MassAdvanceHelper.ClientComplianceTransactionAccountID
-                            If oComplianceCode.ID = 0 Or iComplianceTAcct = 0 Then
+                            If oComplianceCode Is Nothing OrElse oComplianceCode.ID = 0 OrElse iComplianceTAcct = 0 Then
                                 tmpErrMsg = "Process cancelled due to improper Compliance Cost Center settings."
                                 LogError(tmpErrMsg)
                                 bPostFine = False
@@ -2475,7 +2483,7 @@ Public Class Violation
                                         .CostCenterID = iComplianceCostCenterID
                                         .PostingCode = oComplianceCode
                                         .PostingCodeID = oComplianceCode.ID
-                                        .Description = String.Format("{0} - {1} {2}", mKBCat.CategoryName, mKBItem.ItemName, mViolationNumber)
+                                        .Description = String.Format("{0} - {1} {2}", KBCat.CategoryName, KBItem.ItemName, mViolationNumber)
                                         .PostingDate = dtActionDate
                                         .RefNumber = ""
                                         .Source = 0
@@ -2488,7 +2496,7 @@ Public Class Violation
                                     With oTransactionProcess
                                         .ARTransactions.Add(oARTransaction)
                                         .Amount = mNextStage.FineAmount
-                                        .Description = mKBCat.CategoryName & " - " & mKBItem.ItemName & " (" & mViolationNumber & ")"
+                                        .Description = KBCat.CategoryName & " - " & KBItem.ItemName & " (" & mViolationNumber & ")"
                                         .PostingCode = oComplianceCode
                                         .PostingDate = dtActionDate
                                         .Source = 0
@@ -2501,6 +2509,8 @@ Public Class Violation
                                         bPostFine = False
                                     End If
                                 Catch ex As Exception
+                                    LogError("Process cancelled due to error posting Fine: " & vbNewLine & ex.Message)
+                                    bPostFine = False
                                 End Try
                             Else
                                 bPostFine = False
