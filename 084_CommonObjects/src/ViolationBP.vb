@@ -299,6 +299,7 @@ Public Class ViolationBP
         For Each dr As DataRow In drlist
             Dim On1 As New OtherNote(dr)
             mARNotes.Add(On1)
+            mAllNotes &= On1.Note & vbCrLf
         Next
 
     End Sub
