@@ -145,7 +145,7 @@ Public Class WorkFlowAction
 
     Public Sub New(ByVal dr As DataRow)
         mActionID = xNullFunctions.iNull(dr("ActionID"))
-        mItemType = xNullFunctions.iNull(dr("ItemID"))
+        mItemType = xNullFunctions.iNull(dr("ItemType"))
         mItemID = xNullFunctions.iNull(dr("ItemID"))
         mActionType = xNullFunctions.iNull(dr("ActionType"))
         mActionDate = xNullFunctions.dNull(dr("ActionDate"))
@@ -173,6 +173,7 @@ Public Class WorkFlowAction
                         BuildParam.BuildParam(OleDb.OleDbType.Integer, SharedObjects.Globals.gUsr.RefID, "@UserID"),
                         BuildParam.BuildParam(OleDb.OleDbType.Integer, 0, "@NewID")
                     }.ToArray(GetType(OleDb.OleDbParameter))
+        myParams(myParams.Length - 1).Direction = ParameterDirection.Output
         Return myParams
     End Function
 
