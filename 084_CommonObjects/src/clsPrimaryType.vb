@@ -75,8 +75,8 @@ Public Class PrimaryType
         End Get
     End Property
     ''' <summary>
-    ''' Category.PriorTotal adds only each direct account's own PriorTotal, without nested child
-    ''' accounts.
+    ''' Category.PriorTotal uses each account's PriorPeriodTotal, so nested child accounts are
+    ''' included here.
     ''' </summary>
     ReadOnly Property PriorTotal As Decimal
         Get
@@ -235,7 +235,7 @@ Public Class Category
         End Get
     End Property
     ''' <summary>
-    ''' Unlike PriorTotal, this uses PriorPeriodTotal, which walks nested child accounts.
+    ''' Like PriorTotal, this uses PriorPeriodTotal, which walks nested child accounts.
     ''' </summary>
     ReadOnly Property PriorYTDTotal As Decimal
         Get
@@ -249,7 +249,7 @@ Public Class Category
         Get
             PriorTotal = 0
             For Each c As ReportAccount In ChildAccounts
-                PriorTotal += c.PriorTotal
+                PriorTotal += c.PriorPeriodTotal
             Next
         End Get
     End Property
