@@ -347,7 +347,7 @@ Public Class frmACHSchedulerSettings
                     prm.IsDeleted = False
                 Case AlmeVo.Enums.SchedulerParamTypes.BankToProcess
                     bBankExists = True
-                    prm.ParamValue = CType(Me.cmbBanks.SelectedItem, Bank).BankID
+                    If Me.cmbBanks.SelectedItem IsNot Nothing Then prm.ParamValue = CType(Me.cmbBanks.SelectedItem, Bank).BankID
                     prm.IsDeleted = False
                 Case AlmeVo.Enums.SchedulerParamTypes.ClientToProcess
                     ' Clients are rebuilt after this loop from the checked list.
@@ -446,7 +446,7 @@ Public Class frmACHSchedulerSettings
             prm.TaskTypeID = AlmeVo.Enums.TaskTypes.ACH_Batch
             mSchedItem.Parameters.Add(prm)
         End If
-        If Not bBankExists Then
+        If Not bBankExists AndAlso Me.cmbBanks.SelectedItem IsNot Nothing Then
             prm = New SchedulerItemParameter
             prm.IsDeleted = False
             prm.ParamType = AlmeVo.Enums.SchedulerParamTypes.BankToProcess
