@@ -61,6 +61,8 @@ Public Class frmAPDistReportOptions
                     Me.clbBanks.Items.Add(xObj, False)
                 End If
             Next
+        Else
+            MsgBox("Unable to load the accounts." & vbCrLf & sErr, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
         End If
 
         'check to hide the dates
