@@ -243,8 +243,10 @@ Public Class frmAPPSchedulerSettings
     End Sub
     Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
         Dim lsMessage As String = ""
-        ' A selected interval type is required, because the cast reads its ID directly.
-        mSchedItem.IntervalType = CType(CType(cmbIntervalType.SelectedItem, ComboObj).ID, Enums.ScheduleIntervals)
+        ' When no interval type is selected (a stored type not in the list), the stored type is kept.
+        If cmbIntervalType.SelectedItem IsNot Nothing Then
+            mSchedItem.IntervalType = CType(CType(cmbIntervalType.SelectedItem, ComboObj).ID, Enums.ScheduleIntervals)
+        End If
 
         Dim lShInterval As Integer = 0
         Dim mSchedItemParam As SchedulerItemParameter
