@@ -60,18 +60,18 @@ Public Class frmAgingbyPCOptionsSingleCC
             Dim sError As String = ""
             Dim Params As New ArrayList
 
+            ' Added before the load, so it is present even if the load fails. ID 0 / "NONE" means
+            ' no cost center and is the default choice.
+            Dim oObj = New SharedObjects.ComboObj(0, "NONE")
+            cmbCostCenter.Items.Add(oObj)
+            cmbCostCenter.SelectedIndex = 0
+
             Params.Add(BuildParam(OleDb.OleDbType.Integer, xNullFunctions.iNull(mClientID, 1, True), "@ClientID", ParameterDirection.Input, 0))
 
             If Not Globals.DT.ExecuteSPFill("[LoadCostCenters]", Params.ToArray(GetType(OleDb.OleDbParameter)), "CC", ds, sError) Then
                 MsgBox(sError, MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, AlmeVo.Globals.gBrandName)
                 Exit Sub
             End If
-
-            ' Added only after the load succeeds. ID 0 / "NONE" means no cost center and is the
-            ' default choice.
-            Dim oObj = New SharedObjects.ComboObj(0, "NONE")
-            cmbCostCenter.Items.Add(oObj)
-            cmbCostCenter.SelectedIndex = 0
 
             For Each dr As DataRow In ds.Tables("CC").Rows
                 oObj = New SharedObjects.ComboObj(xNullFunctions.iNull(dr("CostCenterID"), 0, True), xNullFunctions.sNull(dr("CostCenterNumber"), 0, True) & " - " & xNullFunctions.sNull(dr("CostCenterName"), 0, True))
