@@ -423,13 +423,14 @@ Public Class frmAutomatedBankingIntegration
         Next
 
         ' The task is saved before the Data Vault step below. If that step fails, the task stays
-        ' saved. An exception there is ignored, and the dialog still closes with OK.
+        ' saved. An error there is reported, and the dialog stays open.
         If Not mSchedItem.Save(erMsg) Then
             MsgBox(erMsg, MsgBoxStyle.Exclamation, gBrandName)
             Exit Sub
         End If
 
         Try
+            erMsg = ""
 
             If CType(Me.cmbBanks.SelectedItem, ListItem).Tag = AdvancedIntegrationBanks.pentegra Then
                 Dim id As Integer = 0
@@ -441,6 +442,10 @@ Public Class frmAutomatedBankingIntegration
                 If id = 0 Then
                     Globals.DT.ExecuteSQL("INSERT INTO ScheduleItems (ItemName, TaskType, IntervalType, Interval, TaskID, SchedTime, Inactive) VALUES ('Data Vault Automated Validation', " & TaskTypes.GenerateDataVaultAutomatedValidations & ", 5, 0, 0, '2017-02-14 23:00:00.000', 0)", erMsg)
                     Globals.DT.SelectScalarObject("SELECT ItemID FROM ScheduleItems WHERE TaskType = " & TaskTypes.GenerateDataVaultAutomatedValidations, id, "i", erMsg)
+                End If
+                If erMsg <> "" Then
+                    MsgBox(erMsg, MsgBoxStyle.Exclamation, gBrandName)
+                    Exit Sub
                 End If
 
 
@@ -454,6 +459,10 @@ Public Class frmAutomatedBankingIntegration
                         .ParentID = id
 
                         Globals.DT.SelectScalarObject("SELECT ItemID FROM ScheduleItemParams WHERE ParamType = 5 AND ParentID = " & id, id, "i", erMsg)
+                        If erMsg <> "" Then
+                            MsgBox(erMsg, MsgBoxStyle.Exclamation, gBrandName)
+                            Exit Sub
+                        End If
                         .SetID(id)
 
                         If Not .Save(erMsg) Then
@@ -465,6 +474,8 @@ Public Class frmAutomatedBankingIntegration
                 End If
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, gBrandName)
+            Exit Sub
         End Try
 
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
@@ -606,7 +617,7 @@ Public Class frmAutomatedBankingIntegration
         chkAlertIfProcessNotComplete.Visible = True
         dpAlertIfProcessNotComplete.Visible = True
         chkProcessTransactions.Text = "Process all transactions (for auto-rec and other purposes)"
-        chkProcessChargebacks.Visible = True
+        chkProcessChargebacks.Visible = False
         chkTALBEROPriorAccountValidation.Visible = False
 
         If Me.cmbBanks.SelectedItem IsNot Nothing Then
