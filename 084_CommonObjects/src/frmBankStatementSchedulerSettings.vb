@@ -299,7 +299,7 @@ Public Class frmBankStatementSchedulerSettings
         Dim strerror As String = ""
 
         Dim intInterval As Integer = 0
-        ' IsValidated must run first. It fills in a default task name and may set the port to 22,
+        ' IsValidated must run first. It fills in a default task name and may set a default port,
         ' and both are read below.
         If IsValidated(strerror) Then
 
@@ -440,7 +440,7 @@ Public Class frmBankStatementSchedulerSettings
                 If item.ParamType = Enums.SchedulerParamTypes.Server_Port Then
 
 
-                    ' For FTP and SFTP, IsValidated has already replaced a zero port with 22.
+                    ' For FTP and SFTP, IsValidated has already replaced a zero port with a default.
                     item.ParamValue = xNullFunctions.iNull(txtPort.Text, 0, True)
                     item.IsDeleted = False
                     bsFound = True
@@ -547,6 +547,9 @@ Public Class frmBankStatementSchedulerSettings
         ElseIf cmbIntervalType.SelectedItem Is Nothing Then
             erMsg = "You must select an interval type output before proceeding."
             Return False
+        ElseIf CType(cmbIntervalType.SelectedItem, ComboObj).ID = Enums.ScheduleIntervals.MonthlyAtSpecificTimeAndDay AndAlso cmbDayOfMonth.SelectedItem Is Nothing Then
+            erMsg = "You must select a day of the month before proceeding."
+            Return False
         Else
             ' There is always a selection here, because the constructor selects index 0.
             Select Case CType(cmbOutputType.SelectedItem, ComboObj).ID
@@ -562,7 +565,7 @@ Public Class frmBankStatementSchedulerSettings
                         erMsg = "You must enter a FTP password before proceeding."
                         Return False
                     ElseIf AlmeVo.xNullFunctions.iNull(txtPort.Text, 0, True) = 0 Then
-                        txtPort.Text = 22
+                        txtPort.Text = If(CType(cmbFTPEncryptionType.SelectedItem, ComboObj).ID = 1, 990, 21)
                     End If
                 ' For the server-folder type, the folder path is entered in txtHostName, whose
                 ' label changes to "Server Folder Path". This check does not trim, so a value of
