@@ -252,6 +252,10 @@ Public Class frmBudgetPlanningReportOptions
     Public ReadOnly Property TopDate() As Date
         Get
             ' This is the chosen month's last day at 23:59:59, as built in LoadAvailableMonths.
+            ' With an empty list it is the last day before the fiscal start, also at 23:59:59.
+            If cmbTopMonth.SelectedItem Is Nothing Then
+                Return New Date(mCurFYYearStart.Year, mCurFYYearStart.Month, mCurFYYearStart.Day, 23, 59, 59).AddDays(-1)
+            End If
             Return CDate(DirectCast(cmbTopMonth.SelectedItem, SharedObjects.ComboObj).Tag)
         End Get
     End Property
