@@ -104,6 +104,8 @@ Public Class frmCTAClientContactReportOptions
             Dim al As New ArrayList
             If mClients IsNot Nothing AndAlso mClients.Count > 0 Then
                 For Each co As ComboObj In mClients
+                    ' -1 is the ID the OK handler gives the "All Clients" entry.
+                    If co.ID = -1 Then mAllClients = True
                     ' Skip duplicate IDs from the caller's list.
                     If Not al.Contains(co.ID) Then al.Add(co.ID)
                 Next co
@@ -111,17 +113,15 @@ Public Class frmCTAClientContactReportOptions
                 If al.Count > 0 Then
                     For i As Integer = 0 To clbClients.Items.Count - 1
                         Dim co As ComboObj = CType(clbClients.Items(i), ComboObj)
-                        ' -1 is the ID the OK handler gives the "All Clients" entry.
-                        If co.ID = -1 Then mAllClients = True
                         If al.Contains(co.ID) Then
                             clbClients.SetItemChecked(i, True)
                         End If
                     Next i
                 End If
-                ' Setting this raises CheckedChanged, which enables or disables the list.
-                chkClientAll.Checked = mAllClients
 
             End If
+            ' Setting this raises CheckedChanged, which enables or disables the list.
+            chkClientAll.Checked = mAllClients
         Catch ex As Exception
             erMsg = ex.ToString
             Return False
@@ -164,6 +164,11 @@ Public Class frmCTAClientContactReportOptions
     End Sub
 
     Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
+        Dim erMsg As String = ""
+        If Not FormValidation(erMsg) Then
+            MsgBox(erMsg, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
+            Return
+        End If
         ' Start a new list so a second OK does not add to the first selection.
         mClients = New List(Of ComboObj)
         mAllClients = chkClientAll.Checked
