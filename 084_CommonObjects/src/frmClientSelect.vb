@@ -245,13 +245,16 @@ Public Class frmClientSelect
                         Dim frmPC As New frmPCSelection(sMessage, ci.ID, mDS)
                         frmPC.ShowDialog()
                         ci.Tag = frmPC.PostingCodeID
+                        frmPC.Dispose()
                     End If
                 Else
                     'just handle this no questions ask (we really don't need this one here
-                    For Each dr As DataRow In mDS.Tables("PC").Select("ClientID = " & iNull(ci.ID, 1, True))
-                        ci.Tag = iNull(dr("PostingCodeID"), 0, True)
-                        Exit For
-                    Next
+                    If mDS.Tables.Contains("PC") Then
+                        For Each dr As DataRow In mDS.Tables("PC").Select("ClientID = " & iNull(ci.ID, 1, True))
+                            ci.Tag = iNull(dr("PostingCodeID"), 0, True)
+                            Exit For
+                        Next
+                    End If
                 End If
             End If
 
