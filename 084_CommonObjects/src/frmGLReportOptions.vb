@@ -133,8 +133,8 @@ Public Class frmGLReportOptions
             chkAllGLAccounts.Top = lblTop.Top
             chkShowInactiveAccounts.Top = lblTop.Top
             ' Height is grown before Top is reassigned because it uses the old Top. With the
-            ' designer sizes, the list goes from Top 63, Height 148 to Top 21, Height 198.
-            clbGLAccounts.Height += clbGLAccounts.Top - lblAccounts.Bottom + 4
+            ' designer sizes, the list goes from Top 63, Height 148 to Top 21, Height 190.
+            clbGLAccounts.Height += clbGLAccounts.Top - (lblAccounts.Bottom + 4)
             clbGLAccounts.Top = lblAccounts.Bottom + 4
         End If
 
@@ -468,6 +468,10 @@ Public Class frmGLReportOptions
 
     Private Sub UpdateShowInactiveAccounts()
 
+        Dim checkedIDs As New ArrayList
+        For Each Combo As SharedObjects.ComboObj In clbGLAccounts.CheckedItems
+            checkedIDs.Add(Combo.ID)
+        Next
         ' The Nothing checks cover the constructor's early Checked assignment, which runs before
         ' LoadForm fills the cached lists.
         If chkShowInactiveAccounts.Checked = True And Not mARAllGLAccounts Is Nothing Then
@@ -477,6 +481,12 @@ Public Class frmGLReportOptions
             clbGLAccounts.Items.Clear()
             clbGLAccounts.Items.AddRange(mARActiveGLAccounts)
         End If
+        For Each id As Integer In checkedIDs
+            Dim pindex As Integer = FindAccountItemIndex(id)
+            If pindex > -1 Then
+                clbGLAccounts.SetItemChecked(pindex, True)
+            End If
+        Next
 
     End Sub
 End Class
