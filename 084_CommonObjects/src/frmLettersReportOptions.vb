@@ -45,7 +45,7 @@ Public Class frmLettersReportOptions
             Case ViewerSettings.DateOptions.All
                 ' The upper bound of 12/31/2100 stands in for "no end date".
                 dt_Start = CDate(AlmeVo.xNullFunctions.dNull(Nothing, 0, True)).ToShortDateString
-                dt_End = "12/31/2100 11:59:59 PM"
+                dt_End = New Date(2100, 12, 31, 23, 59, 59)
             Case ViewerSettings.DateOptions.Today
                 dt_Start = Now.ToShortDateString
                 dt_End = dt_Start & " 11:59:59 PM"
@@ -53,37 +53,37 @@ Public Class frmLettersReportOptions
                 dt_Start = DateAdd(DateInterval.Day, -1, Now).ToShortDateString
                 dt_End = dt_Start & " 11:59:59 PM"
             Case ViewerSettings.DateOptions.ThisWeek
-                dt_Start = DateAdd(DateInterval.Day, -Weekday(Now), Now).ToShortDateString
+                dt_Start = DateAdd(DateInterval.Day, 1 - Weekday(Now), Now).ToShortDateString
                 ' Adding one period to the start and then taking off one day gives the last day of
                 ' that period.
                 dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Day, 7, dt_Start)) & " 11:59:59 PM"
             Case ViewerSettings.DateOptions.LastWeek
-                dt_Start = DateAdd(DateInterval.Day, -7, DateAdd(DateInterval.Day, -Weekday(Now), Now)).ToShortDateString
+                dt_Start = DateAdd(DateInterval.Day, -7, DateAdd(DateInterval.Day, 1 - Weekday(Now), Now)).ToShortDateString
                 dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Day, 7, dt_Start)) & " 11:59:59 PM"
             Case ViewerSettings.DateOptions.ThisMonth
-                dt_Start = CDate(Now.Month & "/1/" & Now.Year).ToShortDateString
+                dt_Start = New Date(Now.Year, Now.Month, 1).ToShortDateString
                 dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Month, 1, dt_Start)) & " 11:59:59 PM"
             Case ViewerSettings.DateOptions.LastMonth
                 ' Step back one month from the 1st of this month. In March, the start is February
                 ' 1 and the end is February 28 or 29.
-                dt_Start = DateAdd(DateInterval.Month, -1, CDate(Now.Month & "/1/" & Now.Year)).ToShortDateString
+                dt_Start = DateAdd(DateInterval.Month, -1, New Date(Now.Year, Now.Month, 1)).ToShortDateString
                 dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Month, 1, dt_Start)) & " 11:59:59 PM"
             Case ViewerSettings.DateOptions.ThisQuarter
                 ' Choose maps the month to the first month of its quarter. For May, Choose returns
                 ' 4, so the start is April 1 and the end is June 30 at 11:59:59 PM.
-                dt_Start = CDate(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10) & "/1/" & Now.Year).ToShortDateString
+                dt_Start = New Date(Now.Year, CInt(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10)), 1).ToShortDateString
                 dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Quarter, 1, dt_Start)) & " 11:59:59 PM"
             Case ViewerSettings.DateOptions.LastQuarter
                 ' Step back one quarter from the start of this quarter. In May, the start is
                 ' January 1 and the end is March 31.
-                dt_Start = DateAdd(DateInterval.Quarter, -1, CDate(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10) & "/1/" & Now.Year)).ToShortDateString
+                dt_Start = DateAdd(DateInterval.Quarter, -1, New Date(Now.Year, CInt(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10)), 1)).ToShortDateString
                 dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Quarter, 1, dt_Start)) & " 11:59:59 PM"
             Case ViewerSettings.DateOptions.ThisYear
-                dt_Start = CDate("1/1/" & Now.Year).ToShortDateString
-                dt_End = CDate("12/31/" & Now.Year) & " 11:59:59 PM"
+                dt_Start = New Date(Now.Year, 1, 1).ToShortDateString
+                dt_End = New Date(Now.Year, 12, 31) & " 11:59:59 PM"
             Case ViewerSettings.DateOptions.LastYear
-                dt_Start = CDate("1/1/" & Now.Year - 1).ToShortDateString
-                dt_End = CDate("12/31/" & Now.Year - 1) & " 11:59:59 PM"
+                dt_Start = New Date(Now.Year - 1, 1, 1).ToShortDateString
+                dt_End = New Date(Now.Year - 1, 12, 31) & " 11:59:59 PM"
             Case ViewerSettings.DateOptions.Since
                 dt_Start = Me.dpSince.Value.ToShortDateString
                 ' "Since" always runs up to the end of today, whatever time it is now.
