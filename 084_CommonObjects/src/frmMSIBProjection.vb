@@ -64,6 +64,8 @@ Public Class frmMSIBProjection
         cmbBudgets.Items.Clear()
         cmbCurrentBudget.Items.Clear()
 
+        If mDS Is Nothing OrElse Not mDS.Tables.Contains("Budgets") Then Exit Sub
+
         Dim sMonth As Integer = dtpFrom.Value.Month
         Dim sDay As Integer = dtpFrom.Value.Day
         Dim sYear As Integer = dtpFrom.Value.Year
@@ -71,12 +73,12 @@ Public Class frmMSIBProjection
         For Each dRow As DataRow In mDS.Tables("Budgets").Rows
             If xNullFunctions.bNull(dRow("Approved"), 0, True) Then
                 Dim isCurrYear As Boolean = False
-                If xNullFunctions.iNull(dRow("Year"), 0, True) < sYear Then
-                    ' An earlier-year budget counts only when FYStartMonth plus the report month
-                    ' passes 12. With FYStartMonth 7 and report month 8, 7 + 8 = 15, so it is
-                    ' listed; with report month 3, 7 + 3 = 10, so it is not. If FYStartMonth
+                If xNullFunctions.iNull(dRow("Year"), 0, True) = sYear - 1 Then
+                    ' A previous-year budget counts only when the report month falls before
+                    ' FYStartMonth. With FYStartMonth 7 and report month 3, it is listed;
+                    ' with report month 8, it is not. If FYStartMonth
                     ' failed to load it stays 0, and only same-year budgets qualify.
-                    If mFYStartMonth + sMonth > 12 Then isCurrYear = True
+                    If sMonth < mFYStartMonth Then isCurrYear = True
                 ElseIf xNullFunctions.iNull(dRow("Year"), 0, True) = sYear Then
                     isCurrYear = True
                 End If
@@ -105,8 +107,8 @@ Public Class frmMSIBProjection
             If Not xNullFunctions.bNull(dRow("Approved"), 0, True) Then
 
                 Dim isCurrYear As Boolean = False
-                If xNullFunctions.iNull(dRow("Year"), 0, True) < sYear Then
-                    If mFYStartMonth + sMonth > 12 Then isCurrYear = True
+                If xNullFunctions.iNull(dRow("Year"), 0, True) = sYear - 1 Then
+                    If sMonth < mFYStartMonth Then isCurrYear = True
                 ElseIf xNullFunctions.iNull(dRow("Year"), 0, True) = sYear Then
                     isCurrYear = True
                 End If
