@@ -278,15 +278,15 @@ Public Class frmMaintenanceReportOptions
                 dt_End = dt_Start & " 11:59:59 PM"
             Case DateOptions.ThisWeek
                 ' Weekday with Sunday as first day gives 1 for Sunday through 7 for Saturday, so
-                ' subtracting it lands on the Saturday before the current week. For Wednesday the
-                ' 17th, Weekday is 4, giving Saturday the 13th, and the end below is Friday the
-                ' 19th at 11:59:59 PM.
-                dt_Start = (DateAdd(DateInterval.Day, (0 - Weekday(Now, FirstDayOfWeek.Sunday)), Now)).ToShortDateString
+                ' subtracting one less than it lands on the Sunday that starts the current week.
+                ' For Wednesday the 17th, Weekday is 4, giving Sunday the 14th, and the end below
+                ' is Saturday the 20th at 11:59:59 PM.
+                dt_Start = (DateAdd(DateInterval.Day, (1 - Weekday(Now, FirstDayOfWeek.Sunday)), Now)).ToShortDateString
                 dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Day, 7, dt_Start)) & " 11:59:59 PM"
             Case DateOptions.LastWeek
-                ' This uses the same Saturday anchor as This Week, moved back seven days. For
-                ' Wednesday the 17th it gives Saturday the 6th through Friday the 12th.
-                dt_Start = (DateAdd(DateInterval.Day, -7, DateAdd(DateInterval.Day, (0 - Weekday(Now, FirstDayOfWeek.Sunday)), Now))).ToShortDateString
+                ' This uses This Week's Sunday start, moved back seven days. For Wednesday the
+                ' 17th it gives Sunday the 7th through Saturday the 13th.
+                dt_Start = (DateAdd(DateInterval.Day, -7, DateAdd(DateInterval.Day, (1 - Weekday(Now, FirstDayOfWeek.Sunday)), Now))).ToShortDateString
                 dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Day, 7, dt_Start)) & " 11:59:59 PM"
             Case DateOptions.ThisMonth
                 dt_Start = CDate(Now.Month & "/1/" & Now.Year).ToShortDateString
