@@ -12,6 +12,8 @@ Public Class frmMaintenanceReportOptionsRG
     Private Sub LoadInvoicedOptions()
         Dim li As ListItem
 
+        cmbMaintInvoice.Items.Clear()
+
         li = New ListItem
         li.Text = "All Items"
         li.Value = 0
@@ -55,13 +57,15 @@ Public Class frmMaintenanceReportOptionsRG
         li.Value = 0
         cboCategories.Items.Add(li)
 
-        For Each row As DataRow In ds.Tables("Categories").Rows
+        If ds.Tables.Contains("Categories") Then
+            For Each row As DataRow In ds.Tables("Categories").Rows
 
-            li = New ListItem
-            li.Text = xNullFunctions.sNull(row("CategoryName"))
-            li.Value = xNullFunctions.iNull(row("KBCatID"))
-            cboCategories.Items.Add(li)
-        Next
+                li = New ListItem
+                li.Text = xNullFunctions.sNull(row("CategoryName"))
+                li.Value = xNullFunctions.iNull(row("KBCatID"))
+                cboCategories.Items.Add(li)
+            Next
+        End If
 
         bChanging = True
         ' Setting the index fires cboCategories_SelectedIndexChanged, which rebuilds cboItems for
@@ -100,17 +104,18 @@ Public Class frmMaintenanceReportOptionsRG
 
         cmdString = "EXEC " & routine & " " & xNullFunctions.iNull(SharedObjects.Globals.gUsr.RefID, 1)
 
-        Globals.DT.SelectFill(cmdString, "E", mDS, sErrorMessage)
+        If Globals.DT.SelectFill(cmdString, "E", mDS, sErrorMessage) Then
 
-        For Each Row As DataRow In mDS.Tables("E").Rows
-            li = New ListItem
-            li.Text = xNullFunctions.sNull(Row("FullName"))
-            ' If the result has no EmployeeID column, Value is left at ListItem's default.
-            If Row.Table.Columns.Contains("EmployeeID") Then
-                li.Value = xNullFunctions.iNull(Row("EmployeeID"))
-            End If
-            cboInspectors.Items.Add(li)
-        Next
+            For Each Row As DataRow In mDS.Tables("E").Rows
+                li = New ListItem
+                li.Text = xNullFunctions.sNull(Row("FullName"))
+                ' If the result has no EmployeeID column, Value is left at ListItem's default.
+                If Row.Table.Columns.Contains("EmployeeID") Then
+                    li.Value = xNullFunctions.iNull(Row("EmployeeID"))
+                End If
+                cboInspectors.Items.Add(li)
+            Next
+        End If
 
         cboInspectors.SelectedIndex = 0
     End Sub
@@ -542,14 +547,15 @@ Public Class frmMaintenanceReportOptionsRG
                 cboItems.Enabled = False
             Else
                 sSQL = "EXEC LoadMasterKBItems " & xNullFunctions.iNull(mCategoryItem.Value, 1)
-                Globals.DT.SelectFill(sSQL, "Items", mDS, sFld)
+                If Globals.DT.SelectFill(sSQL, "Items", mDS, sFld) Then
 
-                For Each Row As DataRow In mDS.Tables("Items").Rows
-                    mLi = New ListItem
-                    mLi.Text = xNullFunctions.sNull(Row("ItemName"))
-                    mLi.Value = xNullFunctions.iNull(Row("KBItemID"))
-                    cboItems.Items.Add(mLi)
-                Next
+                    For Each Row As DataRow In mDS.Tables("Items").Rows
+                        mLi = New ListItem
+                        mLi.Text = xNullFunctions.sNull(Row("ItemName"))
+                        mLi.Value = xNullFunctions.iNull(Row("KBItemID"))
+                        cboItems.Items.Add(mLi)
+                    Next
+                End If
                 cboItems.Enabled = True
             End If
             ' "Other" with Value -1 is appended last in both branches.
