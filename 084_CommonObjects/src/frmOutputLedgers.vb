@@ -15,7 +15,7 @@ Public Class frmOutputLedgers
 
     Private mDS As DataSet
     Private bLoading As Boolean = False
-    Private mARUnitAccountSelections As ArrayList
+    Private mARUnitAccountSelections As New ArrayList
 
     Public Sub New()
         InitializeComponent()
