@@ -72,6 +72,7 @@ Public Class frmRentalMgmtFees
             rdoFixedAmount.Enabled = False
             rdoRentsBilled.Enabled = False
             rdoRentsCollected.Enabled = False
+            rdoMinimum.Enabled = False
             txtFixed.Enabled = False
             txtMinimum.Enabled = False
             txtRentBilled.Enabled = False
@@ -103,7 +104,7 @@ Public Class frmRentalMgmtFees
                 mRMGF.FeeType = RentalMgmtFee.MgmtFeeTypes.PercentRentsCollected
                 mRMGF.AmountValue = txtRentCollected.Text
             End If
-            If rdoMinimum.Checked Then
+            If rdoMinimum.Checked AndAlso decNull(txtMinimum.Text.Trim) > 0 Then
                 mRMGF.MinimumAmount = txtMinimum.Text
             Else
                 ' A minimum of 0 means no minimum, which is also how the load step decides whether
