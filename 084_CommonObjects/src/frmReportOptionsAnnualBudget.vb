@@ -133,7 +133,7 @@ Public Class frmReportOptionsAnnualBudget
             If Globals.DT.SelectScalarInteger(sSql, mBudgetYear, erMsg) = False Then Return False
 
             'We will currently use budget approval for reporting
-            sSql = "SELECT MIN([Year]) FROM [Budgets] WHERE [ClientID] = " & mClientID.ToString & " AND [Approved] = 1"
+            sSql = "SELECT MIN([Year]) FROM [Budgets] WHERE [ClientID] = " & mClientID.ToString & " AND [Approved] = 1 AND [IsDeleted] = 0"
             If Globals.DT.SelectScalarInteger(sSql, intYearCount, erMsg) = False Then Return False
 
             ' Example: budget year 2024 and lowest approved year 2020 give 4, so the list holds 0
