@@ -65,6 +65,12 @@ Public Class frmReportOptionsCCSingle
     Private Sub LoadCostCenters()
 
         Try
+            ' The "NONE" entry with ID 0 is added first and selected, so a cost center is
+            ' optional.
+            Dim co As ComboObj = New ComboObj(0, "NONE")
+            cmbCostCenter.Items.Add(co)
+            cmbCostCenter.SelectedIndex = 0
+
             Dim ds As New DataSet
             Dim sErrorString As String = ""
             Dim arParms As New ArrayList
@@ -73,12 +79,6 @@ Public Class frmReportOptionsCCSingle
                 MsgBox(sErrorString, 48 + 0, Globals.gBrandName)
                 Exit Sub
             End If
-
-            ' The "NONE" entry with ID 0 is added first and selected, so a cost center is
-            ' optional.
-            Dim co As ComboObj = New ComboObj(0, "NONE")
-            cmbCostCenter.Items.Add(co)
-            cmbCostCenter.SelectedIndex = 0
 
             For Each dr As DataRow In ds.Tables("CC").Rows
                 ' Shows as "number - name", and the ID is kept in the ComboObj for btnOK_Click.
