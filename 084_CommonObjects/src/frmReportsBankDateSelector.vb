@@ -37,6 +37,7 @@ Public Class frmReportsBankDateSelector
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message, vbInformation, AlmeVo.Globals.gBrandName)
         End Try
     End Sub
     ''' <summary>
