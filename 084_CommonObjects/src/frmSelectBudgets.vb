@@ -73,6 +73,7 @@ Public Class frmSelectBudgets
     Private Sub LoadCurrYearBudgets()
         cmbCurrentBudget.Items.Clear()
         cmbProjectionBudgets.Items.Clear()
+        If mDS Is Nothing OrElse mDS.Tables("Budgets") Is Nothing Then Exit Sub
 
         Dim lCurrCombo As SharedObjects.ComboObj = Nothing
         Dim lPriorCombo As SharedObjects.ComboObj = Nothing
