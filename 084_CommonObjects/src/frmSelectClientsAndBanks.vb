@@ -110,6 +110,9 @@ Public Class frmSelectClientsAndBanks
         ' Active is InActive turned around: a row with InActive = 0 shows Active = 1.
         sSQL = "SELECT ClientID, ClientName, LegalName, ClientCode, CONVERT(bit, CASE WHEN InActive = 0 THEN 1 ELSE 0 END) AS Active, IsTrainingClient AS Training FROM Clients WHERE IsDeleted = 0" & clausula & " ORDER BY ClientName"
         Globals.DT.SelectFillTable(sSQL, mDT, errMsg, "")
+        If errMsg <> "" Then
+            MessageBox.Show(errMsg, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End If
 
         gcMain.DataSource = mDT
         Me.ProcessCheckboxes(False)
@@ -126,6 +129,9 @@ Public Class frmSelectClientsAndBanks
         Dim sSQL As String = ""
         sSQL = "SELECT BankID, Name FROM Banks WHERE IsDeleted = 0" & clausula & " ORDER BY Name"
         Globals.DT.SelectFillTable(sSQL, mDT, errMsg, "")
+        If errMsg <> "" Then
+            MessageBox.Show(errMsg, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End If
 
         gcBanks.DataSource = mDT
         Me.ProcessCheckboxesBanks(False)
@@ -173,8 +179,8 @@ Public Class frmSelectClientsAndBanks
         'Populate banks grid
         For i As Integer = 0 To gvBanks.RowCount - 1
             Dim row As DataRow = CType(gvBanks.GetRow(i), DataRowView).Row
-            ' This uses the same selectList as the client grid, matched here against BankID.
-            If bSelect And selectList Is Nothing Then
+            ' The selectList holds client IDs, so it does not decide which banks are ticked.
+            If bSelect Then
                 gvBanks.SelectRow(i)
             Else
                 If Not selectList Is Nothing Then
