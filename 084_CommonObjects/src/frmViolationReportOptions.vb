@@ -227,38 +227,38 @@ Public Class frmViolationReportOptions
                 dt_End = dt_Start & " 11:59:59 PM"
             Case ViewerSettings.DateOptions.ThisWeek
                 ' Weekday with vbSunday gives 1 for Sunday through 7 for Saturday. On a Wednesday
-                ' (4), the start moves back 4 days to the previous Saturday, and the end is 6 days
-                ' later, on Friday.
-                dt_Start = DateAdd(DateInterval.Day, -CInt(Weekday(Now, vbSunday)), Now).ToShortDateString
+                ' (4), the start moves back 3 days to Sunday, and the end is 6 days later, on
+                ' Saturday.
+                dt_Start = DateAdd(DateInterval.Day, -(CInt(Weekday(Now, vbSunday)) - 1), Now).ToShortDateString
                 dt_End = DateAdd(DateInterval.Day, 7, dt_Start).AddDays(-1) & " 11:59:59 PM"
             Case ViewerSettings.DateOptions.LastWeek
                 ' This is the same week calculation shifted back 7 days.
-                dt_Start = DateAdd(DateInterval.Day, -7, DateAdd(DateInterval.Day, -CInt(Weekday(Now, vbSunday)), Now)).ToShortDateString
+                dt_Start = DateAdd(DateInterval.Day, -7, DateAdd(DateInterval.Day, -(CInt(Weekday(Now, vbSunday)) - 1), Now)).ToShortDateString
                 dt_End = DateAdd(DateInterval.Day, 7, dt_Start).AddDays(-1) & " 11:59:59 PM"
             Case ViewerSettings.DateOptions.ThisMonth
-                dt_Start = CDate(Now.Month & "/1/" & Now.Year).ToShortDateString
+                dt_Start = New Date(Now.Year, Now.Month, 1)
                 ' The end is the first of the next month minus one day. For February, Mar 1 minus
                 ' 1 gives Feb 28 or 29.
                 dt_End = DateAdd(DateInterval.Month, 1, dt_Start).AddDays(-1) & " 11:59:59 PM"
             Case ViewerSettings.DateOptions.LastMonth
-                dt_Start = DateAdd(DateInterval.Month, -1, CDate(Now.Month & "/1/" & Now.Year)).ToShortDateString
+                dt_Start = DateAdd(DateInterval.Month, -1, New Date(Now.Year, Now.Month, 1))
                 dt_End = DateAdd(DateInterval.Month, 1, dt_Start).AddDays(-1) & " 11:59:59 PM"
             Case ViewerSettings.DateOptions.ThisQuarter
                 ' Choose maps each month to the first month of its quarter. August (8) maps to 7,
                 ' so the start is Jul 1 and the end is Oct 1 minus one day, Sep 30.
-                dt_Start = CDate(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10) & "/1/" & Now.Year).ToShortDateString
+                dt_Start = New Date(Now.Year, CInt(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10)), 1)
                 dt_End = DateAdd(DateInterval.Quarter, 1, dt_Start).AddDays(-1) & " 11:59:59 PM"
             Case ViewerSettings.DateOptions.LastQuarter
                 ' DateAdd handles the year rollover here. In February, Jan 1 minus one quarter
                 ' gives Oct 1 of the previous year.
-                dt_Start = DateAdd(DateInterval.Quarter, -1, CDate(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10) & "/1/" & Now.Year)).ToShortDateString
+                dt_Start = DateAdd(DateInterval.Quarter, -1, New Date(Now.Year, CInt(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10)), 1))
                 dt_End = DateAdd(DateInterval.Quarter, 1, dt_Start).AddDays(-1) & " 11:59:59 PM"
             Case ViewerSettings.DateOptions.ThisYear
-                dt_Start = CDate("1/1/" & Now.Year).ToShortDateString
-                dt_End = CDate(CDate("12/31/" & Now.Year) & " 11:59:59 PM")
+                dt_Start = New Date(Now.Year, 1, 1)
+                dt_End = New Date(Now.Year, 12, 31, 23, 59, 59)
             Case ViewerSettings.DateOptions.LastYear
-                dt_Start = CDate("1/1/" & Now.Year - 1).ToShortDateString
-                dt_End = CDate(CDate("12/31/" & Now.Year - 1) & " 11:59:59 PM")
+                dt_Start = New Date(Now.Year - 1, 1, 1)
+                dt_End = New Date(Now.Year - 1, 12, 31, 23, 59, 59)
             Case ViewerSettings.DateOptions.Since
                 ' The picker's own time of day is dropped, so the range starts at midnight of the
                 ' chosen day.
