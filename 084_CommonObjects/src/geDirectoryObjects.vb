@@ -402,8 +402,7 @@ Public Class Division
     End Function
 
     ''' <summary>
-    ''' Always returns True and never sets erMsg. Any error text from ExecuteSQL stays in the
-    ''' local Emsg.
+    ''' Returns False when ExecuteSQL fails, with its error text in erMsg.
     ''' </summary>
     Public Function Delete(ByRef erMsg As String) As Boolean
         Dim Emsg As String = ""
@@ -411,7 +410,10 @@ Public Class Division
         ' The object type, division ID and user ID are joined into one EXEC statement. For
         ' example, a division with ID 12 gives "EXEC DeleteObject <type>, 12, <user>".
         sSql = "EXEC DeleteObject " & ObjectTypes.Division & ", " & iNull(mDivisionID, 1) & ", " & iNull(gUsr.RefID, 1)
-        DT.ExecuteSQL(sSql, Emsg, Nothing)
+        If Not DT.ExecuteSQL(sSql, Emsg, Nothing) Then
+            erMsg = Emsg
+            Return False
+        End If
         Return True
     End Function
 
@@ -429,6 +431,9 @@ Public Class Division
         ' columns that constructor reads.
         Dim strSQL = "EXEC LoadDivisionUsers " & iNull(mDivisionID, 1)
         DT.SelectFill(strSQL, "Users", ds, emsg)
+        If ds.Tables("Users") Is Nothing Then
+            Throw New ApplicationException(emsg)
+        End If
         For Each dr As DataRow In ds.Tables("Users").Rows
             Dim user As New DivisionUser(dr)
             mUsers.Add(user)
