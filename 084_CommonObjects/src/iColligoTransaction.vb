@@ -272,6 +272,10 @@ Public Class iColligoTransaction
             ' no firm matches; FirmName is then null and goes through sNull.
             sql = "SELECT t.Posted, t.ARTransactionID, f.FirmName FROM iColligoTransactions t LEFT JOIN iColligoFirms f ON t.FirmID = f.FirmID WHERE t.ID = " & xNullFunctions.iNull(mID, 1, True)
             DT.SelectFill(sql, "X", ds, eMsg)
+            If Not ds.Tables.Contains("X") Then
+                MsgBox(eMsg, vbExclamation, "Save Error")
+                Return False
+            End If
             ' When no row comes back, the loop does not run, the fields keep their sent values and
             ' Save still returns True.
             For Each dr As DataRow In ds.Tables("X").Rows
