@@ -28,9 +28,8 @@ Public Class kwDataGridView
             Try
                 Return MyBase.ProcessDataGridViewKey(e)
             Catch ex As Exception
-                ' An exception from the base handling is dropped and the key is reported as not
-                ' handled.
-                Return False
+                ' An exception from the base handling is passed on to the caller.
+                Throw
             End Try
         End If
     End Function
