@@ -128,8 +128,10 @@ Public Class kwImageGallery
                 If System.IO.File.Exists(mPath) Then
                     Try
                         ' A Bitmap made from a file keeps that file locked while the Bitmap
-                        ' exists.
-                        PicBox.Image = New Bitmap(mPath)
+                        ' exists, so a copy is shown and the file's Bitmap is released at once.
+                        Using bmpFile As New Bitmap(mPath)
+                            PicBox.Image = New Bitmap(bmpFile)
+                        End Using
                         isGoodPic = True
                     Catch ex As Exception
                         PicBox.Image = NoPicture
@@ -244,7 +246,7 @@ Public Class kwImageGallery
 
         Private Sub PicBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles PicBox.MouseHover
             If Me.mIG Is Nothing = False Then
-                tTip.SetToolTip(PicBox, Replace(mCaption, "&", "&&&"))
+                tTip.SetToolTip(PicBox, mCaption)
             End If
         End Sub
 
@@ -513,6 +515,7 @@ Public Class kwImageGallery
             pnlMain.Size = New Size((pnlBack.Width) - 24, pnlBack.Height - 4)
             e.Graphics.DrawString("right-click to add images", fontDraw, Brushes.DarkRed, (Me.pnlBack.Width - e.Graphics.MeasureString("right-click to add images", fontDraw, 0).Width) / 2, (Me.pnlBack.Height / 2) - 9)
         End If
+        fontDraw.Dispose()
     End Sub
 
 
@@ -527,6 +530,7 @@ Public Class kwImageGallery
         If mPictures.Count = 0 Then
             e.Graphics.DrawString("right-click to add images", fontDraw, Brushes.DarkRed, (Me.pnlBack.Width - e.Graphics.MeasureString("right-click to add images", fontDraw, 0).Width) / 2, (Me.pnlMain.Height / 2) - 9)
         End If
+        fontDraw.Dispose()
     End Sub
 
     Public Class frmFullPicture
