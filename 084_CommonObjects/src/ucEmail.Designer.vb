@@ -22,8 +22,9 @@ Partial Class ucEmail
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ucEmail))
-        Me.BarManager1 = New DevExpress.XtraBars.BarManager()
+        Me.BarManager1 = New DevExpress.XtraBars.BarManager(Me.components)
         Me.tsMain = New DevExpress.XtraBars.Bar()
         Me.tsbAddEmail = New DevExpress.XtraBars.BarButtonItem()
         Me.tsbEditEmail = New DevExpress.XtraBars.BarButtonItem()
@@ -35,7 +36,7 @@ Partial Class ucEmail
         Me.dgMain = New ControlsLib.DJDataGridView()
         Me.colEmail = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colFill = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.cmMain = New System.Windows.Forms.ContextMenuStrip()
+        Me.cmMain = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.cmMainAddEmail = New System.Windows.Forms.ToolStripMenuItem()
         Me.cmMainEditEmail = New System.Windows.Forms.ToolStripMenuItem()
         Me.cmMainDeleteEmail = New System.Windows.Forms.ToolStripMenuItem()
