@@ -17,6 +17,10 @@ Public Class ucRecipientsTreeView
     ''' This stays Nothing until the first toggle.
     ''' </summary>
     Private mCheckedIDs As List(Of Integer) = Nothing
+    ''' <summary>
+    ''' The designer's check of tsbToggleRoles runs its handler once, which turns this to False,
+    ''' the role view that Load shows.
+    ''' </summary>
     Private bHideRoles As Boolean = True
     ''' <summary>
     ''' True while code sets node checks, so AfterCheckNode ignores those changes.
@@ -286,10 +290,11 @@ Public Class ucRecipientsTreeView
 
             ' Only the first level is opened, so role groups start collapsed.
             mHomeNode.Expanded = True
-            tvMain.EndUnboundLoad()
         Catch ex As Exception
             erMsg = ex.ToString()
             Return False
+        Finally
+            tvMain.EndUnboundLoad()
         End Try
         Return True
     End Function
