@@ -528,7 +528,13 @@ Public Class Task
         mType = New TaskType(dr)
 
         If mStatusID > 0 Then
-            mStatus = New TaskStatus(dr)
+            Status = New TaskStatus(dr)
+        End If
+        If dr.Table.Columns.Contains("IsCompleted") Then
+            mCompleted = bNull(dr("IsCompleted"))
+        End If
+        If dr.Table.Columns.Contains("CompletedBy") Then
+            mCompletedBy = iNull(dr("CompletedBy"))
         End If
     End Sub
 #End Region
@@ -545,6 +551,7 @@ Public Class Task
         Dim textBrush As Brush
         Dim taskNameFont = New Font("Arial", 8, FontStyle.Bold)
         Dim taskDescFont = New Font("Arial", 8)
+        Dim stringFormatting As StringFormat = Nothing
 
         Try
             ' Ghost tasks skip the type colours and text entirely and draw as a plain blue block.
@@ -585,7 +592,7 @@ Public Class Task
                 BackgroundBrush = New SolidBrush(Color.DodgerBlue)
             End If
 
-            Dim stringFormatting As New StringFormat(StringFormat.GenericDefault)
+            stringFormatting = New StringFormat(StringFormat.GenericDefault)
             stringFormatting.Trimming = StringTrimming.EllipsisWord
             stringFormatting.FormatFlags = stringFormatting.FormatFlags Or StringFormatFlags.NoClip
 
@@ -604,10 +611,13 @@ Public Class Task
                     ' thick 3-pixel outline is drawn inset, then the pen is narrowed to 1 pixel
                     ' for the outer border below.
                     Dim penColor As Color = Color.FromArgb((255 - backColor.R), (255 - backColor.G), (255 - backColor.B))
+                    checkRectanglePen.Dispose()
                     checkRectanglePen = New Pen(penColor, 3)
                     g.DrawRectangle(checkRectanglePen, New Rectangle(New Point(mRec.Location.X + 2, mRec.Location.Y + 2), New Size(mRec.Size.Width - 4, mRec.Size.Height - 4)))
+                    checkRectanglePen.Dispose()
                     checkRectanglePen = New Pen(penColor, 1)
                 Else
+                    checkRectanglePen.Dispose()
                     checkRectanglePen = New Pen(Color.DeepSkyBlue)
                 End If
             End If
@@ -633,6 +643,10 @@ Public Class Task
             checkRectanglePen.Dispose()
             taskNameFont.Dispose()
             taskDescFont.Dispose()
+            If BackgroundBrush IsNot Nothing Then BackgroundBrush.Dispose()
+            If nameBrush IsNot Nothing Then nameBrush.Dispose()
+            If textBrush IsNot Nothing Then textBrush.Dispose()
+            If stringFormatting IsNot Nothing Then stringFormatting.Dispose()
         End Try
 
         If erMsg <> "" Then
@@ -708,6 +722,7 @@ Public Class Task
         Try
             Try
                 If mTaskID <> 0 Then
+                    If mLinkedEmployeeIDs Is Nothing Then LoadLinks()
                     Dim objData = New CaliberData.Data
                     Dim sSQL As String = "EXEC [DeleteTaskEmployeeLinks] " & iNull(mTaskID, 1)
                     If Not objData.ExecuteSQL(sSQL, erMsg) Then
@@ -717,8 +732,8 @@ Public Class Task
                     ' A deleted task ends with no links at all: the delete above runs and nothing
                     ' is recreated.
                     If Not mIsDeleted Then
-                        ' When the list was never loaded (Nothing), only the current user is
-                        ' linked, so earlier links are not written back.
+                        ' A list that was never loaded is read before the delete above, so earlier
+                        ' links are written back. Without a list only the current user is linked.
                         If mLinkedEmployeeIDs IsNot Nothing Then
                             ' The saving user is always added to the list, so it keeps that ID
                             ' after the save.
