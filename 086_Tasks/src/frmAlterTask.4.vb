@@ -252,15 +252,15 @@ Partial Public Class frmAlterTask
 
                     ' Set day selection option
                     If Me.rdoToday.Checked Then
-                        Me.mTask.DaySelection = Enums.DaySelection.Today
+                        t.DaySelection = Enums.DaySelection.Today
                     ElseIf Me.rdoFirstDay.Checked Then
-                        Me.mTask.DaySelection = Enums.DaySelection.FirstDay
+                        t.DaySelection = Enums.DaySelection.FirstDay
                     ElseIf Me.rdoFirstWeekday.Checked Then
-                        Me.mTask.DaySelection = Enums.DaySelection.FirstWeekDay
+                        t.DaySelection = Enums.DaySelection.FirstWeekDay
                     ElseIf Me.rdoLastDay.Checked Then
-                        Me.mTask.DaySelection = Enums.DaySelection.LastDay
+                        t.DaySelection = Enums.DaySelection.LastDay
                     ElseIf Me.rdoLastWeekday.Checked Then
-                        Me.mTask.DaySelection = Enums.DaySelection.LastWeekDay
+                        t.DaySelection = Enums.DaySelection.LastWeekDay
                     End If
                 Else
                     t.IsRecurring = False
