@@ -42,6 +42,7 @@ Partial Public Class frmAlterTask
 
                                 End If
                             End If
+                            frmET.Dispose()
 
                         End If
                     End If
