@@ -22,6 +22,7 @@ Partial Class frmEditTaskType
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmEditTaskType))
         Me.lblName = New System.Windows.Forms.Label()
         Me.txtName = New DevExpress.XtraEditors.TextEdit()
@@ -29,7 +30,7 @@ Partial Class frmEditTaskType
         Me.btnCancel = New ControlsLib.DJButton()
         Me.lblDesc = New System.Windows.Forms.Label()
         Me.txtDesc = New ControlsLib.BMMultiLineTextBox()
-        Me.ep = New System.Windows.Forms.ErrorProvider()
+        Me.ep = New System.Windows.Forms.ErrorProvider(Me.components)
         Me.lblPreview = New System.Windows.Forms.Label()
         Me.pnlPreview = New System.Windows.Forms.Panel()
         Me.lblBodyText = New System.Windows.Forms.Label()
