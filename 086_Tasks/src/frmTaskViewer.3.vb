@@ -240,7 +240,7 @@ Partial Public Class frmTaskViewer
 
                     If dateDefault = dNull(Nothing, 0, True, Nothing) Then dateDefault = GetSelectedDate(12, 0)
 
-                    Dim frmNewTask As New frmAlterTask(mUserID, mBrandName, bAllDayClick, dateDefault, mTaskSettings)
+                    Using frmNewTask As New frmAlterTask(mUserID, mBrandName, bAllDayClick, dateDefault, mTaskSettings)
                     ' A cancelled dialog or a dialog with no task saves nothing and still returns
                     ' True.
                     If frmNewTask.ShowDialog = DialogResult.OK AndAlso frmNewTask.Task IsNot Nothing Then
@@ -251,16 +251,18 @@ Partial Public Class frmTaskViewer
                         ' reload fails, False is returned even though the save already happened.
                         If Not LoadTasks(erMsg) Then Return False
                     End If
+                    End Using
                 Else
                     ' An existing task is opened with the selected date, not with its own start
                     ' date.
-                    Dim frmNewTask As New frmAlterTask(gTask, mUserID, mBrandName, bAllDayClick, GetSelectedDate(), mTaskSettings)
+                    Using frmNewTask As New frmAlterTask(gTask, mUserID, mBrandName, bAllDayClick, GetSelectedDate(), mTaskSettings)
                     If frmNewTask.ShowDialog = DialogResult.OK AndAlso frmNewTask.Task IsNot Nothing Then
                         If Not frmNewTask.Task.Save(erMsg) Then
                             Return False
                         End If
                         If Not LoadTasks(erMsg) Then Return False
                     End If
+                    End Using
                 End If
                 ' The all-day flag is cleared only on the success path. Any False return leaves it
                 ' set for the next dialog.
@@ -290,13 +292,14 @@ Partial Public Class frmTaskViewer
                 ' If no task is selected, nothing happens and True is returned.
                 Dim t As Task = mTaskList.Find(Function(c) c.IsSelected)
                 If t IsNot Nothing Then
-                    Dim frmNewTask As New frmAlterTask(t, mUserID, mBrandName, bAllDayClick, GetSelectedDate(), mTaskSettings)
+                    Using frmNewTask As New frmAlterTask(t, mUserID, mBrandName, bAllDayClick, GetSelectedDate(), mTaskSettings)
                     If frmNewTask.ShowDialog = DialogResult.OK AndAlso frmNewTask.Task IsNot Nothing Then
                         If Not frmNewTask.Task.Save(erMsg) Then
                             Return False
                         End If
                         If Not LoadTasks(erMsg) Then Return False
                     End If
+                    End Using
                 End If
                 bAllDayClick = False
             Catch ex As Exception
@@ -332,6 +335,7 @@ Partial Public Class frmTaskViewer
                         ' this is a recurring task
                         Dim frm As New frmChangeSeries("Do you wish to delete the entire repeating series or this single task?")
                         Dim res As DialogResult = frm.ShowDialog
+                        frm.Dispose()
                         If res = DialogResult.Yes Then
                             ' delete the whole series
                             Dim params As OleDbParameter() = CType((New ArrayList From {
@@ -365,6 +369,7 @@ Partial Public Class frmTaskViewer
                 bAllDayClick = False
             Catch ex As Exception
                 erMsg = ex.Message
+                Return False
             End Try
             Return True
 
@@ -462,10 +467,10 @@ Partial Public Class frmTaskViewer
                         If t Is Nothing Then
                             t = curTask
                         Else
-                            ' The strict < keeps the unplotted task with the lowest HowTall, and
+                            ' The strict > keeps the unplotted task with the highest HowTall, and
                             ' on a tie the earlier one wins. A non-null task passed in is the
                             ' starting candidate even if it is plotted.
-                            If curTask.HowTall < t.HowTall Then
+                            If curTask.HowTall > t.HowTall Then
                                 t = curTask
                             End If
                         End If
