@@ -249,6 +249,8 @@ Partial Public Class frmTaskViewer
                 g2.FillRectangle(Brushes.White, 0, 0, xb, 4900)
                 g2.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
                 For xRow As Integer = 0 To mRowsCount
+                    br.Dispose()
+                    pe.Dispose()
                     If minutes <> 0 Then
                         br = New SolidBrush(Color.Gray)
                         pe = New Pen(Color.Gray)
@@ -265,6 +267,7 @@ Partial Public Class frmTaskViewer
                         Dim ploc As New Drawing.Point(xa + 2, ya + 2)
                         ' Once a PM label is reached, every later label is drawn in maroon.
                         If str.Contains("PM") Then
+                            brAM.Dispose()
                             brAM = New SolidBrush(Color.Maroon)
                         End If
                         g2.DrawString(str.Replace("AM", "A").Replace("PM", "P"), fnt, brAM, New Point(xa + 2, ya + 2))
@@ -309,6 +312,8 @@ Partial Public Class frmTaskViewer
                 If Not System.IO.File.Exists(mSavePath & "bmpLeft.bmp") Then
                     btmLeft1.Save(mSavePath & "bmpLeft.bmp")
                 End If
+                g2.Dispose()
+                btmLeft1.Dispose()
                 If pnlLeft Is Nothing Then
                     pnlLeft = New PlannerPanel
                     pnlScheduled.Controls.Add(pnlLeft)
@@ -316,8 +321,9 @@ Partial Public Class frmTaskViewer
                 pnlLeft.Location = New Point(0, 0)
                 pnlLeft.Size = New Size(50, 4900)
                 If System.IO.File.Exists(mSavePath & "bmpLeft.bmp") Then
-                    Dim bmp As New Bitmap(mSavePath & "bmpLeft.bmp")
-                    pnlLeft.BackgroundImage = CType(bmp.Clone, Bitmap)
+                    Using bmp As New Bitmap(mSavePath & "bmpLeft.bmp")
+                        pnlLeft.BackgroundImage = New Bitmap(bmp)
+                    End Using
                 Else
                     erMsg = mSavePath & "bmpLeft.bmp not found."
                 End If
@@ -358,8 +364,9 @@ Partial Public Class frmTaskViewer
 
         Try
             If System.IO.File.Exists(mSavePath & "bmpRight.bmp") Then
-                Dim bmp As New Bitmap(mSavePath & "bmpRight.bmp")
-                pnlTasks.BackgroundImage = CType(bmp.Clone, Bitmap)
+                Using bmp As New Bitmap(mSavePath & "bmpRight.bmp")
+                    pnlTasks.BackgroundImage = New Bitmap(bmp)
+                End Using
                 pnlTasks.Location = New Point(pnlLeft.Width + pnlLeft.Location.X, 0)
                 pnlTasks.Size = New Size(pnlScheduled.Width - pnlLeft.Width, 4900)
                 Return True
@@ -378,6 +385,7 @@ Partial Public Class frmTaskViewer
                 For xRow As Integer = 0 To mRowsCount
                     ' Every fourth line is an hour line, drawn black and thicker. The quarter-hour
                     ' lines in between are gray.
+                    pe.Dispose()
                     If xRow Mod 4 <> 0 Then
                         pe = New Pen(Color.Gray)
                     Else
@@ -394,9 +402,12 @@ Partial Public Class frmTaskViewer
                     Directory.CreateDirectory(mSavePath)
                 End If
                 btmRight1.Save(mSavePath & "bmpRight.bmp")
+                g3.Dispose()
+                btmRight1.Dispose()
                 If System.IO.File.Exists(mSavePath & "bmpRight.bmp") Then
-                    Dim bmp As New Bitmap(mSavePath & "bmpRight.bmp")
-                    pnlTasks.BackgroundImage = CType(bmp.Clone, Bitmap)
+                    Using bmp As New Bitmap(mSavePath & "bmpRight.bmp")
+                        pnlTasks.BackgroundImage = New Bitmap(bmp)
+                    End Using
                     pnlTasks.Location = New Point(pnlLeft.Width + pnlLeft.Location.X, 0)
                     pnlTasks.Size = New Size(pnlScheduled.Width - pnlLeft.Width, 4900)
                 End If
@@ -441,7 +452,7 @@ Partial Public Class frmTaskViewer
                 Dim row As Integer = 1
                 ' This is the number of tiles per row. A 404-pixel panel fits 4, at x = 3, 103,
                 ' 203 and 303. If no tile fits, every task starts a new row.
-                xUtan = CInt((pnlAllDay.Width - 4) / 100)
+                xUtan = (pnlAllDay.Width - 4) \ 100
                 For Each tsk As Task In list3
                     If count > xUtan Then
                         row += 77
