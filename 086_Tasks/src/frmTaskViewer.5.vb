@@ -85,13 +85,14 @@ Partial Public Class frmTaskViewer
 			Do While minutes Mod 15 <> 0
 				minutes += 1
 			Loop
-			' DateTime rejects minute 60, so a full hour is reset to 0; the hour is left as it is.
+			' DateTime rejects minute 60, so a full hour is reset to 0 and the hour is advanced.
 			If minutes = 60 Then
 				minutes = 0
+				h += 1
 			End If
 			' A match needs PosTime to carry this same 1 January 2000 date, because the full date
 			' is compared, not just the time.
-			Dim ts As Date = New DateTime(2000, 1, 1, h, minutes, 0)
+			Dim ts As Date = New DateTime(2000, 1, 1).AddHours(h).AddMinutes(minutes)
 
 			' Nothing scrolls before the time slots exist, or when no slot matches the rounded
 			' time.
