@@ -264,6 +264,7 @@ Partial Public Class frmTaskViewer
             ' Tasks are reloaded only after the type dialog closes, so edited types show on the
             ' task list.
             frmTaskTypeList.ShowDialog()
+            frmTaskTypeList.Dispose()
 
             sError = ""
             If Not LoadTasks(sError, False) Then
@@ -416,8 +417,8 @@ Partial Public Class frmTaskViewer
         Dim sw As Stopwatch = Stopwatch.StartNew
 
         Try
-            ' Hover on the timed grid is tracked only while this control has focus.
-            If Me.Focused Then
+            ' Hover on the timed grid is tracked only while this control or one of its children has focus.
+            If Me.ContainsFocus Then
                 Dim m As Task
                 Dim bMouseOnObject As Boolean = False
                 Dim rTest As System.Drawing.Rectangle
