@@ -15,7 +15,7 @@ Partial Public Class frmTaskViewer
     Private Sub pnlTasks_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles pnlTasks.Paint
         LogStart("Toolboxes.Daily Tasks")
         ' Skip painting while tasks are loading.
-        If bLoading Then Exit Sub
+        If bLoading Then LogEnd() : Exit Sub
 
         Dim sError As String = ""
         If Not DrawScheduledTasks(e.Graphics, sError) Then
@@ -87,6 +87,7 @@ Partial Public Class frmTaskViewer
 
         Dim fPersonal As New frmTaskTypeList(mBrandName, True)
         fPersonal.ShowDialog()
+        fPersonal.Dispose()
         Dim sError As String = ""
         ' Reload after the dialog closes so that changed personal colours are drawn.
         If Not LoadTasks(sError, False) Then
