@@ -319,8 +319,8 @@ Module xNullFunctions
         If IsDBNull(value) Then If AllowNull Then gNull = "NULL" : Exit Function Else gNull = "''" : Exit Function
         If value.ToString = "" And AllowNull Then gNull = "NULL" : Exit Function
         Try
-            ' The text is quoted as it is, with no apostrophe escaping.
-            gNull = "'" & value.ToString & "'"
+            ' Single quotes in the text are doubled before it is quoted.
+            gNull = "'" & Replace(value.ToString, "'", "''") & "'"
         Catch exc As Exception
             ex = exc
             If AllowNull Then gNull = "NULL" Else gNull = "''"
