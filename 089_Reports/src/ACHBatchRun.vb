@@ -213,7 +213,7 @@ Public Class ACHBatchRun : Inherits ReportBase
                     SBHTML.Append(vbNewLine)
                     SBHTML.Append("<td></td>")
                     SBHTML.Append("<td>")
-                    SBHTML.Append(sNull(dr("ClientName")))
+                    SBHTML.Append(System.Net.WebUtility.HtmlEncode(sNull(dr("ClientName"))))
                     SBHTML.Append("</td>")
                     SBHTML.Append("<td align=""center"">")
                     SBHTML.Append(CDate(dNull(dr("ACHBatchDate"))).ToShortDateString)
