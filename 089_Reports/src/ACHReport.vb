@@ -244,13 +244,14 @@ Public Class ACHReport
                         If Not bAddThisRecord AndAlso (mURD.IncludeCurrentOwners And bNull(dr("IsCurrent"), 0, True) = True) Then bAddThisRecord = True
                         If bAddThisRecord Then
                             html.Append("<tr>")
+                            odtype = UserReportDefinition.ColumnTypes.Blank
                             TotalRecs += 1 'increment totals 
                             'display each column
                             For Each ucol As UserReportDefinition.URDCol In mURD.URDColumns1
                                 If ucol.Include Then 'if to be included
-                                    ' odtype is declared outside the row loop, so its value
-                                    ' carries from one cell to the next, and also from the end
-                                    ' of one row to the start of the next.
+                                    ' odtype is reset to Blank at the start of each row, so its
+                                    ' value carries from one cell to the next within a row only,
+                                    ' matching the header classes.
                                     If ucol.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then odtype = ucol.ColumnType Else odtype = odtype
                                     html.Append("<td class=""" & odtype.ToString & """ align=""" & ucol.TextAlign & """>")
                                     html.Append(ucol.GetColumnValue(dr, mURD.PriorOwnerField, UserReportDefinition.ColumnTypes.Blank))
@@ -474,39 +475,39 @@ Public Class ACHReport
                         html.Append("<td align=""left"">")
                         html.Append(System.Net.WebUtility.HtmlEncode(sNull(dr("AccountNumber"), 0, True)))
                         html.Append("</td>")
-                        html.Append("<td align=""left""&nbsp;</td>")
+                        html.Append("<td align=""left"">&nbsp;</td>")
 
                         html.Append("<td align=""left"">")
                         html.Append(System.Net.WebUtility.HtmlEncode(sNull(dr("Name"), 0, True)))
                         html.Append("</td>")
-                        html.Append("<td align=""left""&nbsp;</td>")
+                        html.Append("<td align=""left"">&nbsp;</td>")
 
                         html.Append("<td align=""left"">")
                         html.Append(System.Net.WebUtility.HtmlEncode(sNull(dr("PlanName"), 0, True)))
                         html.Append("</td>")
-                        html.Append("<td align=""left""&nbsp;</td>")
+                        html.Append("<td align=""left"">&nbsp;</td>")
 
                         html.Append("<td align=""left"">")
                         html.Append(System.Net.WebUtility.HtmlEncode(sNull(dr("Address1"), 0, True)))
                         html.Append("</td>")
-                        html.Append("<td align=""left""&nbsp;</td>")
+                        html.Append("<td align=""left"">&nbsp;</td>")
 
                         html.Append("<td align=""left"">")
                         ' The stored value is base64-encrypted: it is decrypted first, then
                         ' cut down to the last four digits when that option is on.
                         html.Append(ValidateToShowLast4Digits(bShowOnlyLast4Digits, SharedObjects.Functions.DECRYPT64(sNull(dr("RoutingNumber"), 0, True))))
                         html.Append("</td>")
-                        html.Append("<td align=""left""&nbsp;</td>")
+                        html.Append("<td align=""left"">&nbsp;</td>")
 
                         html.Append("<td align=""left"">")
                         html.Append(ValidateToShowLast4Digits(bShowOnlyLast4Digits, SharedObjects.Functions.DECRYPT64(sNull(dr("BankAccountNumber"), 0, True))))
                         html.Append("</td>")
-                        html.Append("<td align=""left""&nbsp;</td>")
+                        html.Append("<td align=""left"">&nbsp;</td>")
 
                         html.Append("<td align=""left"">")
                         html.Append(CDate(dNull(dr("StartDate"), 0, True)).ToShortDateString)
                         html.Append("</td>")
-                        html.Append("<td align=""left""&nbsp;</td>")
+                        html.Append("<td align=""left"">&nbsp;</td>")
 
                         Dim strdate As String = ""
                         ' An end date before the cutoff prints as an empty cell instead of a
@@ -519,22 +520,22 @@ Public Class ACHReport
                         html.Append("<td align=""left"">")
                         html.Append(strdate)
                         html.Append("</td>")
-                        html.Append("<td align=""left""&nbsp;</td>")
+                        html.Append("<td align=""left"">&nbsp;</td>")
 
                         html.Append("<td align=""center"">")
                         html.Append(IIf(bNull(dr("Recurring"), 0, True), "X", ""))
                         html.Append("</td>")
-                        html.Append("<td align=""left""&nbsp;</td>")
+                        html.Append("<td align=""left"">&nbsp;</td>")
 
                         html.Append("<td align=""center"">")
                         html.Append(IIf(bNull(dr("Manual"), 0, True), "X", ""))
                         html.Append("</td>")
-                        html.Append("<td align=""left""&nbsp;</td>")
+                        html.Append("<td align=""left"">&nbsp;</td>")
 
                         html.Append("<td align=""center"">")
                         html.Append(IIf(bNull(dr("OneTime"), 0, True), "X", ""))
                         html.Append("</td>")
-                        html.Append("<td align=""left""&nbsp;</td>")
+                        html.Append("<td align=""left"">&nbsp;</td>")
 
                         html.Append("<td align=""center"">")
                         html.Append(IIf(bNull(dr("Active"), 0, True), "X", ""))
