@@ -100,9 +100,9 @@ Public Class APAgingReport
                 '-----------------------------------------------------------------------------------
                 mURD.SortColumns()
                 Try
-                    ' These sums are declared once outside the cost center loop and never reset.
-                    ' With ByCostCenter, each totals row therefore carries the running sum of
-                    ' every cost center printed so far.
+                    ' These sums are declared once outside the cost center loop and reset at the
+                    ' top of each pass. With ByCostCenter, each totals row therefore carries only
+                    ' its own cost center.
                     Dim decCurrTotal As Decimal = 0
                     Dim decDay30Total As Decimal = 0
                     Dim decDay60Total As Decimal = 0
@@ -136,6 +136,11 @@ Public Class APAgingReport
                         scc = CType(mARCCS(0), ComboObj)
                     End If
                     While bNeedCC
+                        decCurrTotal = 0
+                        decDay30Total = 0
+                        decDay60Total = 0
+                        decDay90Total = 0
+                        decTotalTotal = 0
                         Dim iCostCenterID As Integer
                         If scc IsNot Nothing Then
                             iCostCenterID = CInt(scc.ID)
@@ -559,9 +564,8 @@ Public Class APAgingReport
                         'figure out what day range every thing belongs in
                         Dim bInclude As Boolean = True
                         ' A voided row is dropped only if its VoidDate is on or before the as-of
-                        ' date, so a bill voided later still shows as open. The group check below
-                        ' runs before bInclude is tested, so a dropped row can still open a group
-                        ' and set its label.
+                        ' date, so a bill voided later still shows as open. Only an included row
+                        ' can open a group and set its label.
                         If xNullFunctions.bNull(dR("Voided"), 0, True) AndAlso CDate(xNullFunctions.dNull(dR("VoidDate"), 0, True)) <= Me.mASOfDate Then
                             bInclude = False
                         End If
@@ -569,7 +573,7 @@ Public Class APAgingReport
                         ' 0 while the open group is also 0 starts a group too, so every bill-less
                         ' row gets its own total line instead of all of them merging. This works
                         ' only because rows arrive sorted by InvoiceID.
-                        If icInvoice <> xNullFunctions.iNull(dR("InvoiceID"), 0, True) Or (icInvoice = 0 And xNullFunctions.iNull(dR("InvoiceID"), 0, True) = 0) Then
+                        If bInclude AndAlso (icInvoice <> xNullFunctions.iNull(dR("InvoiceID"), 0, True) Or (icInvoice = 0 And xNullFunctions.iNull(dR("InvoiceID"), 0, True) = 0)) Then
                             If icInvoice > -1 Then
                                 'write total row
                                 sb.Append("<tr>")
@@ -760,6 +764,8 @@ Public Class APAgingReport
                         sb.Append(ControlChars.NewLine)
                         bNeedCC = False
                     Else
+                        sb.Append("</table>")
+                        sb.Append(ControlChars.NewLine)
                         If iCurrentCC < mARCCS.Count - 1 Then
                             iCurrentCC += 1
                             scc = CType(mARCCS(iCurrentCC), ComboObj)
@@ -784,6 +790,8 @@ Public Class APAgingReport
                     'Add the total for need totals
                     'dump the grand totals
                     Dim iMaxCols As Integer = 10   '9 + 1 for cell col span
+                    sb.Append("<table width = ""100%"" border = ""0"">")
+                    sb.Append(ControlChars.NewLine)
                     sb.Append("<tr><td><table width=""100%"" class=""bodyStyle"" cellspacing=""0"" cellpadding=""0"" border=""0"">")
                     sb.Append("<thead>")
                     sb.Append("<tr><td class=""header"" colspan=""")
@@ -796,6 +804,7 @@ Public Class APAgingReport
                     sb.Append(""">")
                     sb.Append(ReportTitle)
                     sb.Append(" - Totals")
+                    sb.Append("</td></tr>")
                     sb.Append("<tr><td class=""header"" colspan=""")
                     sb.Append(iMaxCols)
                     sb.Append(""">Period Through: ")
