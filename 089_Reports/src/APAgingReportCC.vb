@@ -439,6 +439,11 @@ Public Class APAgingReportCC
                     ' the style block and closing tags.
                     For i As Integer = 0 To mARCCS.Count - 1
                         Dim iCCID As Integer = CType(mARCCS(i), ComboObj).ID
+                        dClientTotalCurrent = 0.0
+                        dClientTotal30day = 0.0
+                        dClientTotal60day = 0.0
+                        dClientTotal90day = 0.0
+                        dClientTotal = 0.0
                         sb.Append("<table width = ""100%"" border = ""0"">")
                         sb.Append(vbCrLf)
                         'firm name
@@ -588,10 +593,12 @@ Public Class APAgingReportCC
 
                         'firm & logo table end
                         sb.Append("</td></tr></table>")
+                        sb.Append("</table>")
+                        If mbPageBreakByCostCenter AndAlso i < mARCCS.Count - 1 Then
+                            sb.Append("<p class=""break""></p>")
+                        End If
                     Next
 
-                    sb.Append("</table>")
-                    'firm & logo table end
                     sb.Append(vbCrLf)
                     sb.Append("</body></html>")
 
