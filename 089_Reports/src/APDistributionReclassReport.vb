@@ -277,10 +277,10 @@ Public Class APDistributionReclassReport
                                 'Account Totals
 
                                 sb.Append("<tr>")
-                                ' The label spans lCols - 2 cells, followed by one cell for
+                                ' The label spans lCols - 1 cells, followed by one cell for
                                 ' the amount.
                                 sb.Append("<td class=""total"" align=""right"" colspan = """)
-                                sb.Append((lCols - 2).ToString)
+                                sb.Append((lCols - 1).ToString)
                                 sb.Append(""">Total ")
                                 sb.Append(WebUtility.HtmlEncode(str))
                                 sb.Append(": </td>")
@@ -353,7 +353,7 @@ Public Class APDistributionReclassReport
                         sb.Append(FormatCurrency(xNullFunctions.decNull(r("LineItemAmount")) - xNullFunctions.decNull(r("UnpaidAmount")), 2))
                         sb.Append("</td>")
                         sb.Append("</tr>")
-                        If mbIncludeAttachment Or mbIncludeCheckImage Then
+                        If mbIncludeAttachment Or mbIncludeSummary Or mbIncludeCheckImage Then
                             ' Each invoice is queued once, at its first line, so attachments
                             ' come out in the report's row order. The guard above matches the
                             ' condition that created the list, so the list is never Nothing
@@ -371,7 +371,7 @@ Public Class APDistributionReclassReport
                         'Account Totals
                         sb.Append("<tr>")
                         sb.Append("<td class=""total"" align=""right"" colspan = """)
-                        sb.Append((lCols - 2).ToString)
+                        sb.Append((lCols - 1).ToString)
                         sb.Append(""">Total ")
                         sb.Append(WebUtility.HtmlEncode(str))
                         sb.Append(": </td>")
@@ -402,7 +402,7 @@ Public Class APDistributionReclassReport
                             Case UserReportDefinition.ColumnTypes.APDistPayee
                                 sSort = "PostingDate ASC, Payee" & IIf(mURD.SortORder = UserReportDefinition.SortOrders.DESC, " DESC", " ASC")
                             Case UserReportDefinition.ColumnTypes.APDistPostingDate
-                                sSort = "PostingDate ASC, PostingDate" & IIf(mURD.SortORder = UserReportDefinition.SortOrders.DESC, " DESC", " ASC")
+                                sSort = "Payee ASC, PostingDate" & IIf(mURD.SortORder = UserReportDefinition.SortOrders.DESC, " DESC", " ASC")
                         End Select
                     End If
                     ' The distinct payees are collected and sorted first. Each payee then gets
@@ -419,11 +419,13 @@ Public Class APDistributionReclassReport
                         ' The subtotal variable is shared with account mode and is reset here
                         ' at the start of each payee group.
                         lAcctTotal = 0
+                        sb.Append("<tr>")
                         sb.Append("<td colspan = """)
                         sb.Append(lCols.ToString)
                         sb.Append(""">")
                         sb.Append(WebUtility.HtmlEncode(p))
                         sb.Append("</td>")
+                        sb.Append("</tr>")
                         ' All rows are sorted and scanned again for every payee, and only rows
                         ' whose payee equals p are printed.
                         Dim arow() As DataRow = mDS.Tables("Data").Select("", sSort)
@@ -461,7 +463,7 @@ Public Class APDistributionReclassReport
                                 sb.Append(FormatCurrency(xNullFunctions.decNull(r("LineItemAmount")) - xNullFunctions.decNull(r("UnpaidAmount")), 2))
                                 sb.Append("</td>")
                                 sb.Append("</tr>")
-                                If mbIncludeAttachment Or mbIncludeCheckImage Then
+                                If mbIncludeAttachment Or mbIncludeSummary Or mbIncludeCheckImage Then
                                     If mOrderedInvoices.Contains(xNullFunctions.iNull(r("InvoiceID"))) = False Then
                                         mOrderedInvoices.Add(xNullFunctions.iNull(r("InvoiceID")))
                                     End If
@@ -471,7 +473,7 @@ Public Class APDistributionReclassReport
                         Next
                         sb.Append("<tr>")
                         sb.Append("<td class=""total"" align=""right"" colspan = """)
-                        sb.Append((lCols - 2).ToString)
+                        sb.Append((lCols - 1).ToString)
                         sb.Append(""">Total ")
                         sb.Append(WebUtility.HtmlEncode(p))
                         sb.Append(": </td>")
@@ -486,7 +488,7 @@ Public Class APDistributionReclassReport
                 'Grand Totals
                 sb.Append("<tr>")
                 sb.Append("<td align=""right"" colspan = """)
-                sb.Append((lCols - 2).ToString)
+                sb.Append((lCols - 1).ToString)
                 sb.Append("""><b>Grand Total: </b></td>")
                 sb.Append("<td class=""total"" align=""right"">")
                 sb.Append(FormatCurrency(lGTTotal, 2))
