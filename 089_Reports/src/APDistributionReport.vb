@@ -330,8 +330,8 @@ Public Class APDistributionReport
                         sb.Append(FormatCurrency(xNullFunctions.decNull(dr("LineItemAmount")) - xNullFunctions.decNull(dr("UnpaidAmount")), 2))
                         sb.Append("</td>")
                         sb.Append("</tr>")
-                        '   Add to our list or invoices if we are including Attachments or Check Image.
-                        If (mbIncludeAttachment Or mbIncludeCheckImage) Then
+                        '   Add to our list or invoices if we are including Attachments, Summary or Check Image.
+                        If (mbIncludeAttachment Or mbIncludeSummary Or mbIncludeCheckImage) Then
                             ' Contains keeps each invoice once, in first-seen order. The
                             ' attachment sequence later depends on that order.
                             If Not orderedInvoiceIDs.Contains(xNullFunctions.iNull(dr("InvoiceID"))) Then
@@ -436,8 +436,8 @@ Public Class APDistributionReport
                                 sb.Append(FormatCurrency(xNullFunctions.decNull(dr("LineItemAmount")) - xNullFunctions.decNull(dr("UnpaidAmount")), 2))
                                 sb.Append("</td>")
                                 sb.Append("</tr>")
-                                '   Add to our list or invoices if we are including Attachments or Check Image.
-                                If (mbIncludeAttachment Or mbIncludeCheckImage) Then
+                                '   Add to our list or invoices if we are including Attachments, Summary or Check Image.
+                                If (mbIncludeAttachment Or mbIncludeSummary Or mbIncludeCheckImage) Then
                                     If Not orderedInvoiceIDs.Contains(xNullFunctions.iNull(dr("InvoiceID"))) Then
                                         orderedInvoiceIDs.Add(xNullFunctions.iNull(dr("InvoiceID")))
                                     End If
