@@ -25,10 +25,12 @@ Public Class APIChangeLog
         mStartDate = StartDate
         mEndDate = EndDate
         Me.ReportTitle = sReportTitle
-        ' Both bounds are widened to whole days, so a change made any time on the end date is
-        ' included; an end of 3/5 14:30 becomes 3/5 23:59:59.
+        ' Both bounds are widened to whole days (the end only when it is set), so a change made
+        ' any time on the end date is included; an end of 3/5 14:30 becomes 3/5 23:59:59.
         mStartDate = New Date(mStartDate.Year, mStartDate.Month, mStartDate.Day, 0, 0, 0)
-        mEndDate = New Date(mEndDate.Year, mEndDate.Month, mEndDate.Day, 23, 59, 59)
+        If mEndDate > xNullFunctions.dNull(Nothing) Then
+            mEndDate = New Date(mEndDate.Year, mEndDate.Month, mEndDate.Day, 23, 59, 59)
+        End If
     End Sub
 
     Public Overrides ReadOnly Property ReportName() As String
