@@ -495,8 +495,6 @@ Partial Public Class ARAgingDetailByPC
                                         Next
                                         sb.Append("</tr>")
                                         sb.Append(vbNewLine)
-                                        sb.Append("</tr>")
-                                        sb.Append(vbNewLine)
                                     End If
                                 Next
                                 sb.Append("<tr><td>&nbsp;</td></tr>")
