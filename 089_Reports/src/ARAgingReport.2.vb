@@ -218,6 +218,7 @@ Partial Public Class ARAgingReport
 														i += 1
 													End While
 												Catch ex As Exception
+													sumCol = UserReportDefinition.ColumnTypes.ARAgingTransactionAccount
 												End Try
 											End If
 
