@@ -296,7 +296,8 @@ Partial Public Class ARAgingReport
                                                 If lastCType = UserReportDefinition.ColumnTypes.Blank Then
                                                     ' If only Blank columns precede the amount column,
                                                     ' the walk indexes below zero and throws. The
-                                                    ' exception is swallowed, lastCType stays Blank, and
+                                                    ' exception is swallowed, lastCType returns to its
+                                                    ' initial ARAgingTransactionAccount, and
                                                     ' lastType is still set to True below.
                                                     Try
                                                         Dim y As Integer = 2
@@ -305,7 +306,7 @@ Partial Public Class ARAgingReport
                                                             y += 1
                                                         End While
                                                     Catch ex As Exception
-
+                                                        lastCType = UserReportDefinition.ColumnTypes.ARAgingTransactionAccount
                                                     End Try
                                                 End If
                                                 lastType = True
