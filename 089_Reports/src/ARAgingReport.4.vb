@@ -26,7 +26,7 @@ Dim ts As String = ""
 If xNullFunctions.sNull(dr("Address1"), 0, True) <> "" Then ts &= xNullFunctions.sNull(dr("Address1"), 0, True)
 ' The space separator is added only when text is already present, so no leading
 ' separator is added.
-If xNullFunctions.sNull(dr("Address1"), 0, True) <> "" Then ts = ts & IIf(ts = "", "", " ") & xNullFunctions.sNull(dr("Address1"), 0, True)
+If xNullFunctions.sNull(dr("Address2"), 0, True) <> "" Then ts = ts & IIf(ts = "", "", " ") & xNullFunctions.sNull(dr("Address2"), 0, True)
 Return ts
 End Function
 
