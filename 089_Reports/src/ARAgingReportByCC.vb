@@ -122,7 +122,7 @@ Public Class ARAgingReportByCC
 							sReport.Append("<th class=""" & LastCT.ToString & """ align=""" & CurrentColumn.HeaderAlign & """>")
 							sReport.Append(CurrentColumn.DisplayName)
 							' The empty spans with ids sCur, s30, s60 and s90 are filled with
-							' counts by the script RunReport appends when ShowCounts is set.
+							' this page's counts when ShowCounts is set.
 							sReport.Append("<span id=""sCur""></span></th>")
 						Case UserReportDefinition.ColumnTypes.ARAging30day
 							sReport.Append("<th class=""" & LastCT.ToString & """ align=""" & CurrentColumn.HeaderAlign & """>")
@@ -294,7 +294,7 @@ Public Class ARAgingReportByCC
 				Next
 				sReport.Append("</tr>")
 				' The counts row is written only when ShowCounts is False. When it is True,
-				' the counts go into the heading spans by script instead.
+				' the counts go into this page's heading spans instead.
 				If Not ShowCounts Then
 					' total counts row
 					sReport.Append("<tr>")
@@ -331,6 +331,11 @@ Public Class ARAgingReportByCC
 						End Select
 					Next
 					sReport.Append("</tr>")
+				Else
+					sReport.Replace("<span id=""sCur""></span>", "<span id=""sCur""> (" & mCurrcount.ToString & ")</span>")
+					sReport.Replace("<span id=""s30""></span>", "<span id=""s30""> (" & m30count.ToString & ")</span>")
+					sReport.Replace("<span id=""s60""></span>", "<span id=""s60""> (" & m60count.ToString & ")</span>")
+					sReport.Replace("<span id=""s90""></span>", "<span id=""s90""> (" & m90count.ToString & ")</span>")
 				End If
 				sReport.Append("<tr><td>&nbsp;</td></tr>")
 				' This block runs only when the definition enables the posting-code summary.
@@ -578,6 +583,11 @@ Public Class ARAgingReportByCC
 					sReport.Append("</td>")
 					sReport.Append("</tr>")
 
+				Else
+					sReport.Replace("<span id=""sCur""></span>", "<span id=""sCur""> (" & mCurrcount.ToString & ")</span>")
+					sReport.Replace("<span id=""s30""></span>", "<span id=""s30""> (" & m30count.ToString & ")</span>")
+					sReport.Replace("<span id=""s60""></span>", "<span id=""s60""> (" & m60count.ToString & ")</span>")
+					sReport.Replace("<span id=""s90""></span>", "<span id=""s90""> (" & m90count.ToString & ")</span>")
 				End If
 				sReport.Append("<tr><td>&nbsp;</td></tr>")
 				' Same slot order as the user-layout summary: 0 = 30-day, 1 = 60-day, 2 =
@@ -1021,28 +1031,7 @@ Public Class ARAgingReportByCC
 					Next
 					sAll.Append("</table>")
 					sAll.Append(vbNewLine)
-					If ShowCounts Then
-						sAll.Append("</body>")
-						sAll.Append("<script type=""text/javascript"" language=""javascript"">")
-						' These counters are reset before each page, so the values written
-						' here are the ones left by the last cost center's page.
-						sAll.Append("   sCur.innerText = ' (")
-						sAll.Append(mCurrcount.ToString)
-						sAll.Append(")';")
-						sAll.Append("   s30.innerText = ' (")
-						sAll.Append(m30count.ToString)
-						sAll.Append(")';")
-						sAll.Append("   s60.innerText = ' (")
-						sAll.Append(m60count.ToString)
-						sAll.Append(")';")
-						sAll.Append("   s90.innerText = ' (")
-						sAll.Append(m90count.ToString)
-						sAll.Append(")';")
-						sAll.Append("</script>")
-						sAll.Append("</html>")
-					Else
-						sAll.Append("</body></html>")
-					End If
+					sAll.Append("</body></html>")
 					mHTML &= sAll.ToString
 				End If
 			Catch ex As Exception
