@@ -107,8 +107,8 @@ Public Class ARAgingReportByPostingCodeSelection
 
 	''' <summary>
 	''' Renders mDS into mHTML and needs the total table with the bucket columns that RunReport
-	''' adds. Totals and counts are instance fields and are not reset here, so each call adds to
-	''' values left by an earlier call. Errors while building the page come back through erMsg
+	''' adds. Totals and counts are instance fields that RunReport resets; they are not reset
+	''' here. Errors while building the page come back through erMsg
 	''' with False rather than being thrown.
 	''' </summary>
 	Public Overrides Function RunHTMLReport(ByRef erMsg As String) As Boolean
@@ -345,29 +345,29 @@ Public Class ARAgingReportByPostingCodeSelection
 
 									' On the first printed row only, this finds the first
 									' included amount column that is not at position 0 and
-									' takes the nearest non-blank column to its left. That
-									' column's type becomes sTACT, the column under which
-									' posting code names appear in the summary rows. IndexOf
-									' counts every column, included or not, so the column
-									' found may be hidden. If only blank columns lie to the
-									' left, the index drops below zero, the exception is
-									' swallowed and sTACT stays Blank.
+									' takes the nearest included non-blank column to its left.
+									' That column's type becomes sTACT, the column under which
+									' posting code names appear in the summary rows. If only
+									' blank or hidden columns lie to the left, the index drops
+									' below zero and sTACT returns to ARAgingTransactionAccount.
 									If bFound = False AndAlso (c.ColumnType = UserReportDefinition.ColumnTypes.ARAging30day _
 										Or c.ColumnType = UserReportDefinition.ColumnTypes.ARAging60day _
 										Or c.ColumnType = UserReportDefinition.ColumnTypes.ARAging90day _
 										Or c.ColumnType = UserReportDefinition.ColumnTypes.ARAgingCurrentDue _
 										Or c.ColumnType = UserReportDefinition.ColumnTypes.ARAgingTotalDue) _
 										AndAlso mURD.URDColumns1.IndexOf(c) > 0 Then
-										sTACT = CType(mURD.URDColumns1(mURD.URDColumns1.IndexOf(c) - 1), UserReportDefinition.URDCol).ColumnType
+										Dim cLeft As UserReportDefinition.URDCol = CType(mURD.URDColumns1(mURD.URDColumns1.IndexOf(c) - 1), UserReportDefinition.URDCol)
+										sTACT = If(cLeft.Include, cLeft.ColumnType, UserReportDefinition.ColumnTypes.Blank)
 										If sTACT = UserReportDefinition.ColumnTypes.Blank Then
 											Try
 												Dim i As Integer = 2
 												Do While sTACT = UserReportDefinition.ColumnTypes.Blank
-													sTACT = CType(mURD.URDColumns1(mURD.URDColumns1.IndexOf(c) - i), UserReportDefinition.URDCol).ColumnType
+													cLeft = CType(mURD.URDColumns1(mURD.URDColumns1.IndexOf(c) - i), UserReportDefinition.URDCol)
+													sTACT = If(cLeft.Include, cLeft.ColumnType, UserReportDefinition.ColumnTypes.Blank)
 													i += 1
 												Loop
 											Catch ex As Exception
-
+												sTACT = UserReportDefinition.ColumnTypes.ARAgingTransactionAccount
 											End Try
 										End If
 
@@ -606,8 +606,7 @@ Public Class ARAgingReportByPostingCodeSelection
 												LatePCsTotals(4) += p.TotalSum
 											' Case sTACT is tested after the amount cases, so if
 											' sTACT is one of the amount types the amount cell
-											' wins. When sTACT is Blank, every included blank
-											' column shows the posting code.
+											' wins.
 											Case sTACT
 												html.Append("<td class=""")
 												html.Append(c.ColumnType.ToString())
@@ -1306,16 +1305,18 @@ Public Class ARAgingReportByPostingCodeSelection
 											Or c.ColumnType = UserReportDefinition.ColumnTypes.ARAgingCurrentDue _
 											Or c.ColumnType = UserReportDefinition.ColumnTypes.ARAgingTotalDue) _
 											AndAlso mURD.URDColumns1.IndexOf(c) > 0 Then
-											sTACT = CType(mURD.URDColumns1(mURD.URDColumns1.IndexOf(c) - 1), UserReportDefinition.URDCol).ColumnType
+											Dim cLeft As UserReportDefinition.URDCol = CType(mURD.URDColumns1(mURD.URDColumns1.IndexOf(c) - 1), UserReportDefinition.URDCol)
+											sTACT = If(cLeft.Include, cLeft.ColumnType, UserReportDefinition.ColumnTypes.Blank)
 											If sTACT = UserReportDefinition.ColumnTypes.Blank Then
 												Try
 													Dim i As Integer = 2
 													Do While sTACT = UserReportDefinition.ColumnTypes.Blank
-														sTACT = CType(mURD.URDColumns1(mURD.URDColumns1.IndexOf(c) - i), UserReportDefinition.URDCol).ColumnType
+														cLeft = CType(mURD.URDColumns1(mURD.URDColumns1.IndexOf(c) - i), UserReportDefinition.URDCol)
+														sTACT = If(cLeft.Include, cLeft.ColumnType, UserReportDefinition.ColumnTypes.Blank)
 														i += 1
 													Loop
 												Catch ex As Exception
-
+													sTACT = UserReportDefinition.ColumnTypes.ARAgingTransactionAccount
 												End Try
 											End If
 
@@ -1543,8 +1544,7 @@ Public Class ARAgingReportByPostingCodeSelection
 											html.Append("</td>")
 											LatePCsTotals(4) += p.TotalSum
 										' Same ordering rule as the flat variant: the amount
-										' cases are tested before sTACT, and a Blank sTACT
-										' puts the code name in every blank column.
+										' cases are tested before sTACT.
 										Case sTACT
 											html.Append("<td class=""")
 											html.Append(c.ColumnType.ToString())
@@ -2041,6 +2041,8 @@ Public Class ARAgingReportByPostingCodeSelection
 				' and any later call see the adjusted value.
 				mASOfDate = New DateTime(mASOfDate.Year, mASOfDate.Month, mASOfDate.Day, 23, 59, 59)
 				mDS = New DataSet
+				mTotalCount = 0 : mCurrcount = 0 : m30count = 0 : m60count = 0 : m90count = 0
+				mTotalSum = CDec(0) : mCurrSum = CDec(0) : m30Sum1 = CDec(0) : m60Sum = CDec(0) : m90Sum = CDec(0)
 
 				sSQL = "EXEC [GetLateClientOpenBalancesByPC] " & AlmeVo.xNullFunctions.iNull(Me.ClientID, 0, True) & "," & AlmeVo.xNullFunctions.bNull(mIncludePrior, 1, True) & "," & AlmeVo.xNullFunctions.bNull(mIncludeCurrent, 1, True) & "," & AlmeVo.xNullFunctions.dNull(New DateTime(mASOfDate.Year, mASOfDate.Month, mASOfDate.Day, 23, 59, 59), 1, True) & ", " & AlmeVo.xNullFunctions.bNull(bShowLastPayment, 1, True) & "," & AlmeVo.xNullFunctions.sNull(mPCIDS, 1, True)
 				' Each fill stops the run on failure and leaves the message in erMsg.
