@@ -18,8 +18,8 @@ Public Class ARAgingReportByPostingCodeSelectionAndSingleCC
     Private mIncludePrior As Boolean = True
     Private mIncludeCurrent As Boolean = True
     ''' <summary>
-    ''' The running sums and counts below are instance fields and are not reset in RunHTMLReport.
-    ''' Each call adds to whatever earlier calls left in them.
+    ''' The running sums and counts below are instance fields and are reset at the start of
+    ''' RunHTMLReport, so each call starts from zero.
     ''' </summary>
     Private mTotalCount As Integer = 0
     Private mTotalSum As Decimal = 0
@@ -128,6 +128,16 @@ Public Class ARAgingReportByPostingCodeSelectionAndSingleCC
         ' exceptions outside them reach the outer catch, which logs and rethrows. The Finally logs
         ' the elapsed time in every case.
         Try
+            mTotalCount = 0
+            mTotalSum = 0
+            mCurrSum = 0
+            m30Sum1 = 0
+            m60Sum = 0
+            m90Sum = 0
+            m30count = 0
+            m60count = 0
+            m90count = 0
+            mCurrcount = 0
             If mByCostCenter Then
 
                 Dim ret As Boolean = mARCC.RunHTMLReport(erMsg)
@@ -344,22 +354,24 @@ Public Class ARAgingReportByPostingCodeSelectionAndSingleCC
                                     ' cell will hold the posting-code label in the subtotal rows.
                                     If Not totalFound AndAlso (urdC.ColumnType = UserReportDefinition.ColumnTypes.ARAging30day Or urdC.ColumnType = UserReportDefinition.ColumnTypes.ARAging60day Or urdC.ColumnType = UserReportDefinition.ColumnTypes.ARAging90day Or urdC.ColumnType = UserReportDefinition.ColumnTypes.ARAgingCurrentDue Or urdC.ColumnType = UserReportDefinition.ColumnTypes.ARAgingTotalDue) AndAlso mURD.URDColumns1.IndexOf(urdC) > 0 Then
                                         ' IndexOf counts every column in URDColumns1, including
-                                        ' columns with Include off. The neighbour taken here may
-                                        ' therefore be a hidden column.
-                                        totLct = CType(mURD.URDColumns1(mURD.URDColumns1.IndexOf(urdC) - 1), UserReportDefinition.URDCol).ColumnType
+                                        ' columns with Include off. Hidden columns are treated as
+                                        ' Blank so the label lands in a visible column.
+                                        Dim lc As UserReportDefinition.URDCol = CType(mURD.URDColumns1(mURD.URDColumns1.IndexOf(urdC) - 1), UserReportDefinition.URDCol)
+                                        totLct = If(lc.Include, lc.ColumnType, UserReportDefinition.ColumnTypes.Blank)
                                         If totLct = UserReportDefinition.ColumnTypes.Blank Then
-                                            ' The walk moves left past Blank columns. If only
-                                            ' Blank columns lie to the left, the index goes below
-                                            ' 0 and the exception is swallowed. totLct then stays
-                                            ' Blank, so the label is written into blank cells.
+                                            ' The walk moves left past Blank and hidden columns. If
+                                            ' none other lies to the left, totLct falls back to
+                                            ' ARAgingTransactionAccount.
                                             Try
                                                 Dim ij As Integer = 2
-                                                While totLct = UserReportDefinition.ColumnTypes.Blank
-                                                    totLct = CType(mURD.URDColumns1(mURD.URDColumns1.IndexOf(urdC) - ij), UserReportDefinition.URDCol).ColumnType
+                                                While totLct = UserReportDefinition.ColumnTypes.Blank AndAlso mURD.URDColumns1.IndexOf(urdC) - ij >= 0
+                                                    lc = CType(mURD.URDColumns1(mURD.URDColumns1.IndexOf(urdC) - ij), UserReportDefinition.URDCol)
+                                                    totLct = If(lc.Include, lc.ColumnType, UserReportDefinition.ColumnTypes.Blank)
                                                     ij += 1
                                                 End While
                                             Catch ex As Exception
                                             End Try
+                                            If totLct = UserReportDefinition.ColumnTypes.Blank Then totLct = UserReportDefinition.ColumnTypes.ARAgingTransactionAccount
                                         End If
                                         totalFound = True
                                     End If
@@ -676,16 +688,16 @@ Public Class ARAgingReportByPostingCodeSelectionAndSingleCC
                     If ShowCounts Then
                         sb.Append("</body>")
                         sb.Append("<script type=""text/javascript"" language=""javascript"">")
-                        sb.Append("   sCur.innerText = ' (")
+                        sb.Append("   if (document.getElementById('sCur')) document.getElementById('sCur').innerText = ' (")
                         sb.Append(mCurrcount)
                         sb.Append(")';")
-                        sb.Append("   s30.innerText = ' (")
+                        sb.Append("   if (document.getElementById('s30')) document.getElementById('s30').innerText = ' (")
                         sb.Append(m30count)
                         sb.Append(")';")
-                        sb.Append("   s60.innerText = ' (")
+                        sb.Append("   if (document.getElementById('s60')) document.getElementById('s60').innerText = ' (")
                         sb.Append(m60count)
                         sb.Append(")';")
-                        sb.Append("   s90.innerText = ' (")
+                        sb.Append("   if (document.getElementById('s90')) document.getElementById('s90').innerText = ' (")
                         sb.Append(m90count)
                         sb.Append(")';")
                         sb.Append("</script>")
@@ -802,7 +814,7 @@ Public Class ARAgingReportByPostingCodeSelectionAndSingleCC
                 sb1.Append("</tr>")
                 sb1.Append("</thead>")
                 ' cnt is local to this call. The Counts row therefore shows only the rows printed
-                ' now, even when mTotalCount carries over from an earlier call.
+                ' now.
                 Dim cnt As Integer = 0
                 ' The fixed layout always lists rows by balance, largest first.
                 For Each dr As DataRow In mDS.Tables("total").Select("", "Balance DESC")
