@@ -1255,7 +1255,8 @@ Public Class ARAgingReportByPostingCodeSelectionCC
                 MySB.Append("</script>")
                 MySB.Append("</html>")
             Else
-                mHTML.Append("<"c)
+                MySB.Append("</body>")
+                MySB.Append("</html>")
             End If
             ' The pages are appended after the document head written by RunHTMLReport.
             mHTML += MySB.ToString
