@@ -75,8 +75,8 @@ Public Class ARTransactionReport
     Private mDS As DataSet
 
     ''' <summary>
-    ''' RunHTMLReport appends one subtotal per posting code table and never clears the list, so
-    ''' values set here or left from a previous run add to the grand total.
+    ''' RunHTMLReport clears the list at its start and then appends one subtotal per posting code
+    ''' table, so the grand total holds only the tables of the current run.
     ''' </summary>
     Private mSubTotals As ArrayList
     ''' <summary>
@@ -460,6 +460,7 @@ Public Class ARTransactionReport
             ' The inner Try turns any exception into erMsg and False. The Finally below logs
             ' elapsed time in every case, including the early Return False paths.
             Try
+                mSubTotals = New ArrayList()
                 If mURD Is Nothing Then
 
                     Dim HTML As New StringBuilder("")
@@ -479,8 +480,8 @@ Public Class ARTransactionReport
                             If Not GetPCName(CInt(dTable.TableName), sName, erMsg) Then Return False
                             HTML.Append("<tr><td align=""left""><b><u>" & WebUtility.HtmlEncode(sName) & "</u></b></td></tr>")
                             HTML.Append(vbCrLf)
-                            ' The list is created on first use and then appended to, never
-                            ' replaced.
+                            ' The list is reset at the start of this method and then appended
+                            ' to.
                             If mSubTotals Is Nothing Then mSubTotals = New ArrayList()
                             Dim subTotal As Decimal = 0
                             For Each dr As DataRow In dTable.Rows
@@ -543,9 +544,8 @@ Public Class ARTransactionReport
                                         Dim grandTotal As Decimal = 0
                                         Dim subT As Decimal
                                         ' The grand total is the sum of every entry in mSubTotals,
-                                        ' including values already in the list before this run,
-                                        ' not only the tables just printed. For example, subtotals
-                                        ' 120.50 and -20.00 give 100.50.
+                                        ' that is, the tables printed in this run. For example,
+                                        ' subtotals 120.50 and -20.00 give 100.50.
                                         For Each subT In mSubTotals
                                             grandTotal = grandTotal + subT
                                         Next
@@ -578,15 +578,16 @@ Public Class ARTransactionReport
                     ' read URDColumns1, so all three see the same column order.
                     mURD.SortColumns()
                     Dim iAmountColumn = -1
+                    Dim iIncludedCount As Integer = 0
                     For Each urdc As UserReportDefinition.URDCol In mURD.URDColumns1
                         If urdc.Include = True Then
                             If urdc.ColumnType = UserReportDefinition.ColumnTypes.ARTransAmount Then
-                                ' This is the position in the whole URDColumns1 list, not among
-                                ' included columns only. If several included amount columns exist,
-                                ' the last one wins. It stays -1 when no amount column is
-                                ' included.
-                                iAmountColumn = mURD.URDColumns1.IndexOf(urdc)
+                                ' This is the position among included columns only. If several
+                                ' included amount columns exist, the last one wins. It stays -1
+                                ' when no amount column is included.
+                                iAmountColumn = iIncludedCount
                             End If
+                            iIncludedCount += 1
                         End If
                     Next
                     '* create the HTML
@@ -693,8 +694,8 @@ Public Class ARTransactionReport
                             End If
                             html.Append("<tr><td align=""left""><b><u>" & WebUtility.HtmlEncode(sName) & "</u></b></td></tr>")
                             html.Append(vbCrLf)
-                            ' The list is created on first use and then appended to, never
-                            ' replaced.
+                            ' The list is reset at the start of this method and then appended
+                            ' to.
                             If mSubTotals Is Nothing Then mSubTotals = New ArrayList()
                             Dim subTotal As Decimal = 0
                             For Each rw As DataRow In dr
@@ -781,9 +782,9 @@ Public Class ARTransactionReport
                                     If mSubTotals.Count > 0 Then
                                         Dim grandTotal As Decimal = 0
                                         Dim subT As Decimal
-                                        ' This sums every entry in mSubTotals, including any
-                                        ' present before this run. For example, subtotals 120.50
-                                        ' and -20.00 give a grand total of 100.50.
+                                        ' This sums every entry in mSubTotals, all from this run.
+                                        ' For example, subtotals 120.50 and -20.00 give a grand
+                                        ' total of 100.50.
                                         For Each subT In mSubTotals
                                             grandTotal = grandTotal + subT
                                         Next
