@@ -35,8 +35,8 @@ Public Class InvoiceSummary
         Try
             ' The inner Catch turns any failure while building the page into a False result
             ' and leaves ReportHTML unchanged. This includes a missing Summary table or
-            ' column. Those exceptions never reach the outer Catch, so they are not logged as
-            ' faults.
+            ' column. Those exceptions never reach the outer Catch; they are logged as faults
+            ' here and their message is returned in erMsg.
             Try
                 Dim b As New System.Text.StringBuilder
                 b.Append("<!DOCTYPE html PUBLIC ""-//W3C//DTD XHTML 1.0 Transitional//EN"" ""http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd"">")
@@ -82,7 +82,7 @@ Public Class InvoiceSummary
                 b.Append("font-family:Arial;font-size:8pt;")
                 ' This asks Excel to treat the cells as text, so values keep their shown form
                 ' when the HTML is opened there.
-                b.Append("mso-number-format:\\@;")
+                b.Append("mso-number-format:\@;")
                 b.Append(vbCrLf)
                 b.Append("}")
                 b.Append("table.bodyStyle td.total {")
@@ -133,11 +133,11 @@ Public Class InvoiceSummary
                     b.Append("</td></tr>")
                     b.Append(vbCrLf)
                     b.Append("<tr><td class=""bodyStyle""><b>Client:</b> ")
-                    b.Append(xNullFunctions.sNull(dr("ClientName"), 0, True))
+                    b.Append(System.Net.WebUtility.HtmlEncode(xNullFunctions.sNull(dr("ClientName"), 0, True)))
                     b.Append("</td></tr>")
                     b.Append(vbCrLf)
                     b.Append("<tr><td class=""bodyStyle""><b>Payee:</b> ")
-                    b.Append(xNullFunctions.sNull(dr("PayeeName"), 0, True))
+                    b.Append(System.Net.WebUtility.HtmlEncode(xNullFunctions.sNull(dr("PayeeName"), 0, True)))
                     b.Append("</td></tr>")
                     b.Append(vbCrLf)
                     b.Append("<tr><td class=""bodyStyle""><b>Invoice Date:</b> ")
@@ -232,11 +232,11 @@ Public Class InvoiceSummary
                         b.Append("</td>")
                         b.Append(vbCrLf)
                         b.Append("<td class=""bodyStyle"">")
-                        b.Append(xNullFunctions.sNull(drTran("Description"), 0, True))
+                        b.Append(System.Net.WebUtility.HtmlEncode(xNullFunctions.sNull(drTran("Description"), 0, True)))
                         b.Append("</td>")
                         b.Append(vbCrLf)
                         b.Append("<td class=""bodyStyle"">")
-                        b.Append(xNullFunctions.sNull(drTran("User"), 0, True))
+                        b.Append(System.Net.WebUtility.HtmlEncode(xNullFunctions.sNull(drTran("User"), 0, True)))
                         b.Append("</td>")
                         b.Append(vbCrLf)
                         b.Append("</tr>")
@@ -259,6 +259,8 @@ Public Class InvoiceSummary
 
                 ReportHTML = b.ToString
             Catch ex As Exception
+                erMsg = ex.Message
+                LoggingService.MethodTimeLogger.Fault(GetType(InvoiceSummary).GetMethod("RunHTMLReport", New Type() {GetType(String).MakeByRefType()}), ex)
                 Return False
             End Try
 
