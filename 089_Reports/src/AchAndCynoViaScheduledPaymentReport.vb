@@ -111,7 +111,7 @@ Public Class AchAndCynoViaScheduledPaymentReport
             Set(ByVal value As String)
                 ' The incoming amount is in cents. For example, "12345" is stored as 123.45. The
                 ' getter hands back the Double converted to a String.
-                mCynoViaScheduledPaymentAmount = IIf(Not String.IsNullOrEmpty(value), Double.Parse(value) / 100, 0)
+                mCynoViaScheduledPaymentAmount = If(Not String.IsNullOrEmpty(value), Double.Parse(value) / 100, 0)
             End Set
         End Property
 
@@ -485,6 +485,7 @@ Public Class AchAndCynoViaScheduledPaymentReport
         If Not DT.SelectFill(sSQL, "ACH", mDS, eMsg) Then
             Return False
         End If
+        Return True
     End Function
 
     ''' <summary>
@@ -496,7 +497,9 @@ Public Class AchAndCynoViaScheduledPaymentReport
         Dim cynoViaScheduledPayments As List(Of ScheduledPayments) = GetCynoViaScheduledPayments()
 
         ' Get del Ach Payments
-        GetCaliberAchRecurringHomeOwners(eMsg)
+        If Not GetCaliberAchRecurringHomeOwners(eMsg) Then
+            Throw New InvalidOperationException(CStr(eMsg))
+        End If
         Dim mTable As DataTable = mDS.Tables("ACH")
 
         ' Merge both list (Caliber and CynoVia)
