@@ -201,8 +201,7 @@ Public Class AnnualBudgetReport
         Dim erMsg As String = ""
         sSQL = "SELECT [CostCenterName] FROM [CostCenters] WHERE [CostCenterID] = " & id.ToString()
         If DT.SelectScalarString(sSQL, sCostCenter, erMsg) = False Then
-          MsgBox(erMsg)
-          Return
+          Throw New Exception(erMsg)
         End If
       End If
 
@@ -330,7 +329,7 @@ Public Class AnnualBudgetReport
 "}" & vbCrLf & _
 ".header {" & vbCrLf & _
 "font-family:Arial;font-size:10pt; font-weight:bold;text-align:center;}" & vbCrLf & _
-"@media print { thead {display: table-header-group; } }}" & vbCrLf & _
+"@media print { thead {display: table-header-group; } }" & vbCrLf & _
 "p.break { page-break-before: always; }" & vbCrLf & _
 "</style>" & vbCrLf & _
 "</head>" & vbCrLf & _
@@ -375,6 +374,9 @@ Public Class AnnualBudgetReport
               End If
             End If
           Next
+          If bFirstTime = True Then
+            CreateTableHeader(sHTML, CostCenter)
+          End If
           ' Totals are built per year column in column order, newest year first, matching the
           ' header.
           For Each c As DataColumn In mDS.Tables("Account").Columns
