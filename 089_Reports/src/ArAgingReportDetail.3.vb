@@ -474,6 +474,7 @@ Partial Public Class ArAgingReportDetail
                     End If
                     sBuf.Append("<tr>")
                     For Each cl As URDCol In mURD.URDColumns1
+                      If Not cl.Include Then Continue For
                       If cl Is AcctNumCol Then
 
                         sBuf.Append("<td colspan=""")
