@@ -562,6 +562,7 @@ Public Class ArAgingReportDetailBySingleCC
 
 
                                         For Each col As UserReportDefinition.URDCol In mURD.URDColumns1
+                                            If Not col.Include Then Continue For
                                             If col Is lastCol Then
                                                 sb.Append("<td colspan=""")
                                                 sb.Append(colSpan.ToString)
