@@ -768,6 +768,14 @@ Partial Public Class ArAgingReportDetailbyTAcct
                     'show the Posting Code Summary Totals
                     HtmlStr.Append("<tr><td>&nbsp;</td></tr>")
                     If mbShowPostingCodeSummary Then
+                        If longestCol Is Nothing Then
+                            For Each columntype In mURD.URDColumns1
+                                If columntype.Include Then
+                                    longestCol = columntype
+                                    Exit For
+                                End If
+                            Next
+                        End If
                         ' There are five slots: 0 is 30 days, 1 is 60 days, 2 is 90 days, 3 is
                         ' current and 4 is total. The summary totals row reads them by the same
                         ' indexes. Each slot is seeded with Decimal.Zero so the first += adds to a
