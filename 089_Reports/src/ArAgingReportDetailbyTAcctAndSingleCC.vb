@@ -19,8 +19,8 @@ Public Class ArAgingReportDetailbyTAcctAndSingleCC : Inherits CommonClasses.Repo
     Private mURD As UserReportDefinition = Nothing
     Private ShowCounts As Boolean
     ''' <summary>
-    ''' The four counters start at zero with the instance and are never reset here, so each run
-    ''' adds onto any earlier run's counts. When ShowCounts is set, they are written into the
+    ''' The four counters are set back to zero at the start of each render, so each run counts
+    ''' only its own accounts. When ShowCounts is set, they are written into the
     ''' bucket headers.
     ''' </summary>
     Private countCurrent As Integer
@@ -120,6 +120,10 @@ Public Class ArAgingReportDetailbyTAcctAndSingleCC : Inherits CommonClasses.Repo
         Try
 
             sb = New System.Text.StringBuilder
+            countCurrent = 0
+            count30 = 0
+            count60 = 0
+            count90 = 0
             Try
                 ' Build the HTML
 
@@ -802,7 +806,7 @@ Public Class ArAgingReportDetailbyTAcctAndSingleCC : Inherits CommonClasses.Repo
                                                                     sb.Append("</td>")
                                                                 Case Else
                                                                     sb.Append("<td class=""")
-                                                                    sb.Append(URDCol.ColumnType.ToString)
+                                                                    sb.Append(vPrevColType.ToString)
                                                                     sb.Append(""" align=""")
                                                                     sb.Append(URDCol.TextAlign)
                                                                     sb.Append(""">&nbsp;</td>")
@@ -891,6 +895,14 @@ Public Class ArAgingReportDetailbyTAcctAndSingleCC : Inherits CommonClasses.Repo
                     sb.Append("<tr><td>&nbsp;</td></tr>")
 
                     If mbShowPostingCodeSummary Then
+                        If vNameCol Is Nothing Then
+                            For Each URDCol As UserReportDefinition.URDCol In mURD.URDColumns1
+                                If URDCol.Include Then
+                                    vNameCol = URDCol
+                                    Exit For
+                                End If
+                            Next
+                        End If
                         ' AgingTotals slots: 0 = 30 days, 1 = 60 days, 2 = 90 days, 3 =
                         ' current, 4 = total due. The slots hold boxed Decimals, so the
                         ' additions into them are late-bound and need Option Strict Off.
@@ -966,7 +978,8 @@ Public Class ArAgingReportDetailbyTAcctAndSingleCC : Inherits CommonClasses.Repo
                                                 AgingTotals(4) = AgingTotals(4) + oPCT.TotalSum
                                             ' The posting code name goes into the column whose
                                             ' type matches vNameCol. This Case reads vNameCol,
-                                            ' which only the account loop sets. Because cases
+                                            ' which the account loop sets, or the first included
+                                            ' column when no account row was rendered. Because cases
                                             ' are tried in order, an amount type listed above
                                             ' takes priority over this one.
                                             Case vNameCol.ColumnType
@@ -1064,22 +1077,22 @@ Public Class ArAgingReportDetailbyTAcctAndSingleCC : Inherits CommonClasses.Repo
                     sb.Append("</table>")
                     sb.Append(vbCrLf)
 
-                    ' The script runs after the table has been parsed and refers to the span
-                    ' ids as global names. It appends each bucket's account count in brackets
-                    ' to the header text, for example " (12)".
+                    ' The script runs after the table has been parsed and looks up each span
+                    ' by id, skipping any span that was not written. It appends each bucket's
+                    ' account count in brackets to the header text, for example " (12)".
                     If ShowCounts Then
                         sb.Append("</body>")
                         sb.Append("<script type=""text/javascript"" language=""javascript"">")
-                        sb.Append("   sCur.innerText = ' (")
+                        sb.Append("   if (document.getElementById('sCur')) document.getElementById('sCur').innerText = ' (")
                         sb.Append(countCurrent)
                         sb.Append(")';")
-                        sb.Append("   s30.innerText = ' (")
+                        sb.Append("   if (document.getElementById('s30')) document.getElementById('s30').innerText = ' (")
                         sb.Append(count30)
                         sb.Append(")';")
-                        sb.Append("   s60.innerText = ' (")
+                        sb.Append("   if (document.getElementById('s60')) document.getElementById('s60').innerText = ' (")
                         sb.Append(count60)
                         sb.Append(")';")
-                        sb.Append("   s90.innerText = ' (")
+                        sb.Append("   if (document.getElementById('s90')) document.getElementById('s90').innerText = ' (")
                         sb.Append(count90)
                         sb.Append(")';")
                         sb.Append("</script>")
