@@ -430,7 +430,7 @@ Public Class ArchitecturalReport
 
         If Not DT.ExecuteSPFill("[LoadArchitecturalStepActions]", params, "AA", ds, sSQL) Then
             MsgBox(sSQL, MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
-            Return False
+            Return "&nbsp;"
         End If
 
         ' The inner table opens only when rows exist, and "&nbsp;" replaces an empty result so the
@@ -483,6 +483,9 @@ Public Class ArchitecturalReport
         ' the order must match its signature.
         Dim sSQL As String = "EXEC [GetViewerLogNotes] " & iNull(Type, 1, True) & ", " & iNull(ArchitecturalID, 1, True) & ", " & bNull(_showNonBoardMemberOkNotes, 1, True)
         DT.SelectFill(sSQL, "Notes", ds, sb)
+        If ds.Tables("Notes") Is Nothing Then
+            Return "&nbsp;"
+        End If
 
         If ds.Tables("Notes").Rows.Count > 0 Then
             sRetVal += "<table border=""0"" width=""100%"" cellspacing=""0"" style=""color:#000000; font-size:9pt;"">" & vbCrLf
