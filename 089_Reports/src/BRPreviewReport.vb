@@ -119,17 +119,17 @@ Public Class BRPreviewReport
                 sHTML.Append(vbCrLf)
                 sHTML.Append("<tr><td><table width=""100%"" class=""bodyStyle"" cellspacing=""0"" cellpadding=""0"" border=""0"">")
 
-                ' This is the colspan used for the title rows and the total label. CalcType -1 or
-                ' 0 gives 6, and any other value gives 7. For example, CalcType 0 makes the Total
-                ' label span 5 columns, and CalcType -2 makes it span 6.
+                ' This is the colspan used for the title rows and the total label. Every CalcType
+                ' gives 6, one per table column. For example, CalcType 0 or -2 makes the Total
+                ' label span 5 columns.
                 Dim iHeadersCount As Integer = 6
 
                 Select Case mBR.CalcType
                     Case -2
-                        iHeadersCount += 1
+                        iHeadersCount += 0
                     Case -1, 0
                     Case Else
-                        iHeadersCount += 1
+                        iHeadersCount += 0
                 End Select
 
                 sHTML.Append("<tr><td class=""header"" colspan=""" & iHeadersCount.ToString & """>" & System.Net.WebUtility.HtmlEncode(MyBase.ClientName) & "</td></tr>")
