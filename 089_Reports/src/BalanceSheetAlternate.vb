@@ -29,8 +29,7 @@ Public Class BalanceSheetAlternate
     Private mNetIncomeLabel As String = ""
 
     ''' <summary>
-    ''' These start at zero only at construction and ParseOutData adds onto them, so a second run on
-    ''' the same instance adds to the first run's totals.
+    ''' ParseOutData resets these to zero at the start of each run and then adds onto them.
     ''' </summary>
     Private mNetIncome As Decimal = 0
     Private mRENetIncome As Decimal = 0
@@ -180,6 +179,9 @@ Public Class BalanceSheetAlternate
 
             mAssets = New PrimaryType("Assets")
             mLiabilities = New PrimaryType("Liabilities & Equity")
+
+            mNetIncome = 0
+            mRENetIncome = 0
 
             Dim cRetainedEarningsCat As Category = Nothing
 
