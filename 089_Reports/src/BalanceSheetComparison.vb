@@ -16,9 +16,8 @@ Public Class BalanceSheetComparison
 	Private mNetIncomeLabel					As String = ""
 
 	''' <summary>
-	''' ParseOutData only adds to these and to the RE totals below, or clears them. Nothing
-	''' resets them at the start of a run, so a second RunReport on the same instance starts
-	''' from the previous totals.
+	''' ParseOutData clears these and the RE totals below at the start of each run, then adds
+	''' to them or clears them.
 	''' </summary>
 	Private mCurrOperatingNetIncome			As Decimal = 0.0
 	Private mPriorOperatingNetIncome		As Decimal = 0.0
@@ -179,6 +178,8 @@ Public Class BalanceSheetComparison
 			' before any merging starts.
 			If Not Globals.DT.SelectFill(sSql, "CurrBalances", mDSBalances, erMsg) Then Return False
 
+			mPriorPeriodEndDate = New Date(mPriorPeriodEndDate.Year, mPriorPeriodEndDate.Month, mPriorPeriodEndDate.Day, 23, 59, 59)
+
 			sSql = "EXEC [LoadReportingAccountBalances_PlusInactivesWithNonZeroBalance] " & AlmeVo.xNullFunctions.iNull(ClientID, 1, True) & "," & AlmeVo.xNullFunctions.dNull(mPriorPeriodEndDate, 1, True) & "," & AlmeVo.xNullFunctions.dNull(mPriorFYStartDate, 1, True)
 
 			If Not Globals.DT.SelectFill(sSql, "PriorBalances", mDSBalances, erMsg) Then Return False
@@ -268,6 +269,15 @@ Public Class BalanceSheetComparison
 
 			mAssets = New PrimaryType("Assets")
 			mLiabilities = New PrimaryType("Liabilities & Equity")
+
+			mCurrOperatingNetIncome = 0.0
+			mPriorOperatingNetIncome = 0.0
+			mCurrReserveNetIncome = 0.0
+			mPriorReserveNetIncome = 0.0
+			mOperatingCurrRENetIncome = 0.0
+			mOperatingPriorRENetIncome = 0.0
+			mReserveCurrRENetIncome = 0.0
+			mReservePriorRENetIncome = 0.0
 
 			Dim catOperatingNetIncome As Common_Objects.Category = Nothing
 			Dim catReserveNetIncome As Common_Objects.Category = Nothing
