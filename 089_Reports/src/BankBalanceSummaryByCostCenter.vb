@@ -259,7 +259,7 @@ Public Class BankBalanceSummaryByCostCenter
           sbM.Append("<td colspan=" & Chr(34))
           sbM.Append(cnt)
           sbM.Append(Chr(34) & " class=" & Chr(34) & "reportheader" & Chr(34) & ">")
-          sbM.Append(Me.ClientName)
+          sbM.Append(System.Net.WebUtility.HtmlEncode(Me.ClientName))
           sbM.Append("</td>")
           sbM.Append("</tr>")
 
@@ -302,10 +302,10 @@ Public Class BankBalanceSummaryByCostCenter
               sbM.Append(AlmeVo.xNullFunctions.sNull(dr.Item("CostCenterNumber"), 0, True))
               sbM.Append("</td>")
               sbM.Append("<td colspan=" & Chr(34) & "1" & Chr(34) & ">")
-              sbM.Append(AlmeVo.xNullFunctions.sNull(dr.Item("CostCenterName"), 0, True))
+              sbM.Append(System.Net.WebUtility.HtmlEncode(AlmeVo.xNullFunctions.sNull(dr.Item("CostCenterName"), 0, True)))
               sbM.Append("</td>")
               sbM.Append("<td colspan=" & Chr(34) & "1" & Chr(34) & ">")
-              sbM.Append(AlmeVo.xNullFunctions.sNull(dr.Item("Description"), 0, True))
+              sbM.Append(System.Net.WebUtility.HtmlEncode(AlmeVo.xNullFunctions.sNull(dr.Item("Description"), 0, True)))
               sbM.Append("</td>")
               sbM.Append("<td colspan=" & Chr(34) & "1" & Chr(34) & " align=" & Chr(34) & "right" & Chr(34) & ">")
               ' Each cell is rounded to the currency's decimals, but the total adds the
