@@ -119,6 +119,9 @@ Public Class BankReconciliationsReport
                         Else
                             Return False
                         End If
+                    Else
+                        erMsg = er
+                        Return False
                     End If
                 Else
                     SQL = "EXEC GetLatestReconciliationReport " & xNullFunctions.iNull(mAccountID, 1, True) & ", " & xNullFunctions.dNull(mStartDate, 1, True) & ", " & xNullFunctions.dNull(mEndDate, 1, True)
@@ -133,6 +136,9 @@ Public Class BankReconciliationsReport
                         Else
                             Return False
                         End If
+                    Else
+                        erMsg = er
+                        Return False
                     End If
                 End If
 
