@@ -160,7 +160,7 @@ Public Class BudgetActualComparison
 		Dim sw = Stopwatch.StartNew()
 		Try
 			Try
-				ReportTitle = "Budget Evaluation Report"
+				If String.IsNullOrEmpty(ReportTitle) Then ReportTitle = "Budget Evaluation Report"
 				Dim sbHTML As New StringBuilder
                 sbHTML.Append("<!DOCTYPE html PUBLIC " & Chr(34) & "-//W3C//DTD XHTML 1.0 Transitional//EN" & Chr(34) & " " & Chr(34) & "http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd" & Chr(34) & ">")
                 ' The base columns are indent, account number, account name and the two budget
@@ -343,7 +343,7 @@ Public Class BudgetActualComparison
                 sbHTML.Append("<tr><td colspan=" & Chr(34))
                 sbHTML.Append(iColspan.ToString())
                 sbHTML.Append(Chr(34) & " class=" & Chr(34) & "header" & Chr(34) & ">")
-                sbHTML.Append(ReportTitle)
+                sbHTML.Append(HttpUtility.HtmlEncode(ReportTitle))
                 sbHTML.Append("</td></tr>")
                 sbHTML.Append(vbCrLf)
                 sbHTML.Append("<tr><td>&nbsp;</td></tr>")
@@ -403,7 +403,7 @@ Public Class BudgetActualComparison
 						' "", no subtotal line is written for uncategorised rows.
 						If sNull(dr!CategoryName, 0, True) <> Category Or sNull(dr!CategoryName, 0, True) = "" Then
 							' A category subtotal is written only when the previous category had a
-							' name and at least one row after the first of its type.
+							' name and at least one counted row.
 							' bCheckSubtotals is set to True afterwards so the new category's
 							' header follows.
 							If Category <> "" And bCheckSubtotals = False Then
@@ -432,7 +432,7 @@ Public Class BudgetActualComparison
 								End If
 								If mbIncludeYTDActual Then
 									sbHTML.Append("<td class=" & Chr(34) & "total" & Chr(34) & " align=" & Chr(34) & "right" & Chr(34) & ">")
-									sbHTML.Append(FormatCurrency(YTDSubtotal))
+									sbHTML.Append(FormatCurrency(Abs(YTDSubtotal)))
 									sbHTML.Append("</td>")
 									sbHTML.Append(vbCrLf)
 								End If
@@ -444,12 +444,14 @@ Public Class BudgetActualComparison
 
 							End If
 
+							If Category = "" And sNull(dr!CategoryName, 0, True) <> "" Then bCheckSubtotals = True
 							Category = sNull(dr!CategoryName, 0, True)
 
 							' By this point bCheckSubtotals is True after a subtotal, at the start
-							' of an account type, or after the reset at the end of the previous
-							' type. The header row and label columns are therefore repeated for
-							' every category, and the category sums start again from zero.
+							' of an account type, after the reset at the end of the previous type,
+							' or when uncategorised rows give way to a named category. The header
+							' row and label columns are therefore repeated for every category, and
+							' the category sums start again from zero.
 							If bCheckSubtotals Then
 								CurrSubtotal = 0
 								PriorSubtotal = 0
@@ -514,14 +516,14 @@ Public Class BudgetActualComparison
 
 						' All rows in this loop share one AccountType because of the Select
 						' filter, so this branch runs only on the first row of each type. Setting
-						' bCheckSubtotals to True there keeps the next category change from
-						' writing a subtotal before any row of the new type has been counted.
+						' bCheckSubtotals to False there, as for every other row, lets the next
+						' category change write the subtotal of the category this row is counted in.
 						If LastAcntType <> sNull(dr!AccountType, 0, True) Then
 							CurrSubtotal = 0
 							PriorSubtotal = 0
 							YTDSubtotal = 0
 							LastAcntType = sNull(dr!AccountType, 0, True)
-							bCheckSubtotals = True
+							bCheckSubtotals = False
 						Else
 							bCheckSubtotals = False
 						End If
