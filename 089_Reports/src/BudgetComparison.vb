@@ -184,7 +184,7 @@ Public Class BudgetCompPrimaryType
         Get
             Dim t As Decimal = 0
             Dim bcc As BudgetCompObj
-            For Each bcc In mCostCenters
+            For Each bcc In CostCenters
                 t += bcc.CostCenterTotal
             Next
             Return t
@@ -194,7 +194,7 @@ Public Class BudgetCompPrimaryType
         Get
             Dim t As Decimal = 0
             Dim bcc As BudgetCompObj
-            For Each bcc In mCostCenters
+            For Each bcc In CostCenters
                 t += bcc.YTDCostCenterTotal
             Next
             Return t
@@ -208,7 +208,7 @@ Public Class BudgetCompPrimaryType
         Get
             Dim bHas As Boolean = False
             Dim bcc As BudgetCompObj
-            For Each bcc In mCostCenters
+            For Each bcc In CostCenters
                 For Each ba As Object In bcc.ChildAccounts
                     bHas = True
                     Exit For
