@@ -43,7 +43,7 @@ Partial Public Class BudgetComparisonReport
 				If Not bHideZeros And accountCount = 0 Then accountCount = 1
 				'first, examine any kids
 				For Each objKid As DataRow In mDSBalances.Tables("Balances").Select("ParentID = " & xNullFunctions.iNull(objRow("AccountID")))
-					If xNullFunctions.iNull(objKid("AccountID")) <> 212 Or xNullFunctions.iNull(objKid("AccountID")) <> 246 Then 'this is for restricted checking hardcode for now
+					If xNullFunctions.iNull(objKid("AccountID")) <> 212 AndAlso xNullFunctions.iNull(objKid("AccountID")) <> 246 Then 'this is for restricted checking hardcode for now
 						PeriodBalance += xNullFunctions.decNull(objKid("Balance"))
 						accountCount += xNullFunctions.iNull(objKid("TransactionCount"))
 						For Each objBudget As DataRow In mDSBalances.Tables("Budgeted").Select("Used IS NULL AND AccountID = " & xNullFunctions.iNull(objKid("AccountID")))
@@ -144,15 +144,18 @@ Partial Public Class BudgetComparisonReport
 			' Second pass: accounts with year-to-date activity that the first pass did not
 			' consume.
 			For Each objRow As DataRow In mDSBalances.Tables("ytdBalances").Select("Used IS NULL", "CategoryName, AccountNumber")
+				If Not IsDBNull(objRow("Used")) Then Continue For
+				objRow("Used") = 1
 				Dim PeriodBalance As Decimal = xNullFunctions.decNull(objRow("Balance"))
 				Dim accountCount As Integer = xNullFunctions.iNull(objRow("TransactionCount"))
 
 				Dim PeriodBudget As Decimal = 0
 				Dim YTDBudget As Decimal = 0
 
-				For Each objKid As DataRow In mDSBalances.Tables("ytdBalances").Select("ParentID = " & xNullFunctions.iNull(objRow("AccountID")))
+				For Each objKid As DataRow In mDSBalances.Tables("ytdBalances").Select("Used IS NULL AND ParentID = " & xNullFunctions.iNull(objRow("AccountID")))
 					PeriodBalance += xNullFunctions.decNull(objKid("Balance"))
 					accountCount += xNullFunctions.iNull(objKid("TransactionCount"))
+					objKid("Used") = 1
 
 					' A child without a CostCenterID is matched against cost center 1.
 					For Each objBudget As DataRow In mDSBalances.Tables("Budgeted").Select("Used IS NULL AND AccountID = " & xNullFunctions.iNull(objKid("AccountID")) & " AND CostCenterID = " & xNullFunctions.iNull(objKid("CostCenterID"), 1))
@@ -224,7 +227,7 @@ Partial Public Class BudgetComparisonReport
 					Dim PeriodBudget As Decimal = 0
 					Dim YTDBudget As Decimal = 0
 
-					For Each objKid As DataRow In mDSBalances.Tables("ytdBalances").Select("ParentID = " & xNullFunctions.iNull(objRow("AccountID")))
+					For Each objKid As DataRow In mDSBalances.Tables("ytdBalances").Select("Used IS NULL AND ParentID = " & xNullFunctions.iNull(objRow("AccountID")))
 						PeriodBalance += xNullFunctions.decNull(objKid("Balance"))
 						accountCount += xNullFunctions.iNull(objKid("TransactionCount"))
 
