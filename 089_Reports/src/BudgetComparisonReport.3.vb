@@ -71,7 +71,7 @@ Partial Public Class BudgetComparisonReport
     ''' </summary>
     Private Function CreateYTDChildAccount(ByVal dr As DataRow, ByVal totBalance As Decimal, _
                                         ByVal budgetedBal As Decimal, _
-                                        ByVal YTDBudgetedBal As Integer, _
+                                        ByVal YTDBudgetedBal As Decimal, _
                                         ByVal bShowAccountNumber As Boolean) As ReportAccount
 
         Try
@@ -85,7 +85,7 @@ Partial Public Class BudgetComparisonReport
             act.YTDBudgeted = YTDBudgetedBal
 
             For Each dr2 As DataRow In mDSBalances.Tables("AnnualBudget").Select("AccountID = " & iNull(act.AccountID, 1))
-                act.AnnualBudget = decNull(dr2("BudgetedAmount"))
+                act.AnnualBudget += decNull(dr2("BudgetedAmount"))
             Next
 
             Return act
