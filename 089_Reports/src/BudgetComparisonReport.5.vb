@@ -479,7 +479,7 @@ Partial Public Class BudgetComparisonReport
                         If System.Math.Abs(dActualTotal) = dBudgetTotal Then
                             dVariancePercent = 0
                         ElseIf dActualTotal = 0 And dBudgetTotal <> 0 Then
-                            dVariancePercent = -1
+                            dVariancePercent = 1
                         ElseIf dBudgetTotal = 0 Then
                             If dActualTotal <> 0 Then
                                 dVariancePercent = 1
