@@ -130,7 +130,7 @@ Partial Public Class BudgetComparisonReport
                     If mPostingStart.Month > mFYMonth Then
                         fm = mPostingStart.Month - mFYMonth
                     ElseIf mPostingStart.Month < mFYMonth Then
-                        fm = 12 - mFYMonth - 1
+                        fm = 0
                     ElseIf mPostingStart.Month = mFYMonth Then
                         fm = 0
                     End If
