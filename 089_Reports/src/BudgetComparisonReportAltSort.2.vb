@@ -84,7 +84,7 @@ Partial Public Class BudgetComparisonReportAltSort
 					nTransactionCount += iNull(drYTDAllMonths("TransactionCount"))
 					drYTDAllMonths("Used") = 1
 
-					For Each drChildAcct As DataRow In mDSBalances.Tables("ytdBalances").Select("ParentID = " & iNull(drData("AccountID")))
+					For Each drChildAcct As DataRow In mDSBalances.Tables("ytdBalances").Select("Used IS NULL AND ParentID = " & iNull(drData("AccountID")))
 						ytdBalance += decNull(drChildAcct("Balance"))
 						nTransactionCount += iNull(drChildAcct("TransactionCount"))
 						drChildAcct("Used") = 1
@@ -173,38 +173,41 @@ Partial Public Class BudgetComparisonReportAltSort
 
 			' Second pass: YTD rows not reached from a top-level Balances row in the first pass.
 			For Each drYTDAccts As DataRow In mDSBalances.Tables("ytdBalances").Select("Used IS NULL", "CategoryName, AccountNumber")
+				If Not IsDBNull(drYTDAccts("Used")) Then Continue For
+				drYTDAccts("Used") = 1
 
 				Dim ytdBalance As Decimal = decNull(drYTDAccts("Balance"))
 				Dim nTransactionCount As Integer = iNull(drYTDAccts("TransactionCount"))
 				Dim ytdBudget As Decimal = 0
 				Dim ytdBudgetCostCenter As Decimal = 0
 
-				For Each drYTDAllMonths As DataRow In mDSBalances.Tables("ytdBalances").Select("ParentID = " & iNull(drYTDAccts("AccountID")))
+				For Each drYTDAllMonths As DataRow In mDSBalances.Tables("ytdBalances").Select("Used IS NULL AND ParentID = " & iNull(drYTDAccts("AccountID")))
 					ytdBalance += decNull(drYTDAllMonths("Balance"))
+					drYTDAllMonths("Used") = 1
 					nTransactionCount += iNull(drYTDAllMonths("TransactionCount"))
 
 					For Each drBudgeted2 As DataRow In mDSBalances.Tables("Budgeted").Select("Used IS NULL AND AccountID = " & iNull(drYTDAllMonths("AccountID")) & " AND CostCenterID = " & iNull(drYTDAllMonths("CostCenterID"), 1))
-						' This is assigned, not added, so only the last matching row's amount
-						' remains. Here ytdBudget holds the period Budgeted amount and
+						' This is added, so every matching row's amount counts. Here
+						' ytdBudget holds the period Budgeted amount and
 						' ytdBudgetCostCenter holds the YTDBudgeted amount.
-						ytdBudget = decNull(drBudgeted2("BudgetedAmount"))
+						ytdBudget += decNull(drBudgeted2("BudgetedAmount"))
 						drBudgeted2("Used") = 1
 					Next drBudgeted2
 
 					For Each drYTDBudgeted As DataRow In mDSBalances.Tables("YTDBudgeted").Select("Used IS NULL AND AccountID = " & iNull(drYTDAllMonths("AccountID")) & " AND CostCenterID = " & iNull(drYTDAllMonths("CostCenterID"), 1))
-						ytdBudgetCostCenter = decNull(drYTDBudgeted("BudgetedAmount"))
+						ytdBudgetCostCenter += decNull(drYTDBudgeted("BudgetedAmount"))
 						drYTDBudgeted("Used") = 1
 					Next drYTDBudgeted
 				Next drYTDAllMonths
 
 				Dim annualBudget As Decimal = 0
 				For Each drBudgeted As DataRow In mDSBalances.Tables("Budgeted").Select("Used IS NULL AND AccountID = " & iNull(drYTDAccts("AccountID")))
-					ytdBudget = decNull(drBudgeted("BudgetedAmount"))
+					ytdBudget += decNull(drBudgeted("BudgetedAmount"))
 					drBudgeted("Used") = 1
 				Next drBudgeted
 
 				For Each drYTDBudgeted As DataRow In mDSBalances.Tables("YTDBudgeted").Select("Used IS NULL AND AccountID = " & iNull(drYTDAccts("AccountID")))
-					ytdBudgetCostCenter = decNull(drYTDBudgeted("BudgetedAmount"))
+					ytdBudgetCostCenter += decNull(drYTDBudgeted("BudgetedAmount"))
 					drYTDBudgeted("Used") = 1
 				Next drYTDBudgeted
 
@@ -259,29 +262,29 @@ Partial Public Class BudgetComparisonReportAltSort
 						nTransactionCount += iNull(drBalances("TransactionCount"))
 
 						For Each drBudget As DataRow In mDSBalances.Tables("Budgeted").Select("Used IS NULL AND AccountID = " & iNull(drBalances("AccountID")) & " AND CostCenterID = " & iNull(drBalances("CostCenterID"), 1))
-							nBudget = decNull(drBudget("BudgetedAmount"))
+							nBudget += decNull(drBudget("BudgetedAmount"))
 							drBudget("Used") = 1
 						Next drBudget
 
 						For Each drYTDBudget As DataRow In mDSBalances.Tables("YTDBudgeted").Select("Used IS NULL AND AccountID = " & iNull(drBalances("AccountID")) & " AND CostCenterID = " & iNull(drBalances("CostCenterID"), 1))
-							ytdBudgetCC = decNull(drYTDBudget("BudgetedAmount"))
+							ytdBudgetCC += decNull(drYTDBudget("BudgetedAmount"))
 							drYTDBudget("Used") = 1
 						Next drYTDBudget
 					Next drBalances
 
 					For Each drBudget As DataRow In mDSBalances.Tables("Budgeted").Select("Used IS NULL AND AccountID = " & iNull(drAnnualAccount("AccountID")))
-						nBudget = decNull(drBudget("BudgetedAmount"))
+						nBudget += decNull(drBudget("BudgetedAmount"))
 						drBudget("Used") = 1
 					Next drBudget
 
 					For Each drYTDBudget As DataRow In mDSBalances.Tables("YTDBudgeted").Select("Used IS NULL AND AccountID = " & iNull(drAnnualAccount("AccountID")))
-						ytdBudgetCC = decNull(drYTDBudget("BudgetedAmount"))
+						ytdBudgetCC += decNull(drYTDBudget("BudgetedAmount"))
 						drYTDBudget("Used") = 1
 					Next drYTDBudget
 
-					' The annual amount is not part of this test. With hiding on, an account whose
-					' only figure is its annual budget is dropped.
-					If nBalance = 0 And nBudget = 0 And ytdBudgetCC = 0 And nTransactionCount <> 0 And bHideZeroBalances Then nTransactionCount = 0
+					' The annual amount is part of this test. With hiding on, an account whose
+					' only figure is its annual budget is kept.
+					If nBalance = 0 And nBudget = 0 And ytdBudgetCC = 0 And decNull(drAnnualAccount("BudgetedAmount")) = 0 And nTransactionCount <> 0 And bHideZeroBalances Then nTransactionCount = 0
 
 					If nTransactionCount > 0 Then
 
@@ -302,9 +305,9 @@ Partial Public Class BudgetComparisonReportAltSort
 								Dim category As Common_Objects.Category = primTypeIncomeExpense.GetCategory(drAnnualAccount)
 
 								If category IsNot Nothing Then
-									' The children's YTD balances go in the period-balance
-									' argument, and the YTD balance is passed as 0.
-									category.ChildAccounts.Add(CreateChildAccount(drAnnualAccount, nBalance, 0, nBudget, ytdBudgetCC, bShowAccountNumber))
+									' The children's YTD balances go in the YTD-balance
+									' argument, and the period balance is passed as 0.
+									category.ChildAccounts.Add(CreateChildAccount(drAnnualAccount, 0, nBalance, nBudget, ytdBudgetCC, bShowAccountNumber))
 								End If
 							End If
 						End If
