@@ -158,14 +158,14 @@ Partial Public Class BudgetComparisonReportAltSort
                 Next uc
 
                 ' Both flags are cleared here. The test below therefore depends only on
-                ' bOneTitle: the banner row is written only when a YTD run was found.
+                ' bOneTitle: the banner row is written when a period or YTD run was found.
                 curPerExp = False
                 YTDExp = False
 
                 Dim bOneTitle As Boolean = False
                 ' iYTDStart and iYTDEnd are always set together, so either both are -1 or both
                 ' hold positions.
-                If iYTDStart <> -1 And iYTDEnd <> -1 Then bOneTitle = True
+                If (iYTDStart <> -1 And iYTDEnd <> -1) Or iCurPerStart <> -1 Then bOneTitle = True
 
                 If curPerExp Or bOneTitle Then
                     sbydHTML.Append("<tr>")
@@ -239,6 +239,8 @@ Partial Public Class BudgetComparisonReportAltSort
                 ' A blank column takes the class of the nearest non-blank column before it.
                 ' Before any non-blank column, the class is "Blank".
                 Dim LastColType As UserReportDefinition.ColumnTypes = UserReportDefinition.ColumnTypes.Blank
+
+                sbydHTML.Append("<tr>")
 
                 For Each uc As UserReportDefinition.URDCol In mURD.URDVisibleColumns
                     If uc.Include Then
@@ -1187,7 +1189,7 @@ Partial Public Class BudgetComparisonReportAltSort
                                         VariancePercent = 1
                                     ElseIf ExpenseBudget = 0 Then
                                         If ExpenseActual <> 0 Then
-                                            VariancePercent = 1
+                                            VariancePercent = -1
                                         Else
                                             VariancePercent = 0.00
                                         End If
@@ -1229,7 +1231,7 @@ Partial Public Class BudgetComparisonReportAltSort
                                     If Math.Abs(ExpenseYTDActual) = ExpenseYTDBudget Then
                                         VariancePercent = 0.00
                                     ElseIf ExpenseYTDActual = 0 And ExpenseYTDBudget <> 0 Then
-                                        VariancePercent = -1
+                                        VariancePercent = 1
                                     ElseIf ExpenseYTDBudget = 0 Then
                                         If ExpenseYTDActual <> 0 Then
                                             VariancePercent = 1
@@ -1438,7 +1440,7 @@ Partial Public Class BudgetComparisonReportAltSort
                             Dim YTDPercent As Decimal = 0.00
 
                             If decYTDNetBudget <> 0 Then
-                                ' This percent has no sign realignment step. It is negated for
+                                ' Its sign is realigned with the variance below. It is negated for
                                 ' categories with no income part. Expense-only example:
                                 ' variance -100 over net budget -1,000 gives 10 * -1 = -10,
                                 ' the same "(10.00%)" the period rule gives. An income
@@ -1447,6 +1449,10 @@ Partial Public Class BudgetComparisonReportAltSort
                             Else
                                 YTDPercent = 100 * IIf(decYTDNetIncome > 0, -1, 1)
 
+                            End If
+
+                            If decYTDNetVariance < 0 And YTDPercent > 0 Or decYTDNetVariance > 0 And YTDPercent < 0 Then
+                                YTDPercent = YTDPercent * -1
                             End If
 
                             ' The string is reused. The period percent has already been
@@ -2139,7 +2145,7 @@ Partial Public Class BudgetComparisonReportAltSort
                                     If Math.Abs(ExpenseYTDActual) = ExpenseYTDBudget Then
                                         VariancePercent = 0.00
                                     ElseIf ExpenseYTDActual = 0 And ExpenseYTDBudget <> 0 Then
-                                        VariancePercent = -1
+                                        VariancePercent = 1
                                     ElseIf ExpenseYTDBudget = 0 Then
                                         If ExpenseYTDActual <> 0 Then
                                             VariancePercent = 1
