@@ -335,10 +335,10 @@ Partial Public Class BudgetComparisonReportAltSort
                         If Math.Abs(decCatActualTotal) = decCatBudgetTotal Then
                             decVariancePercent = 0
                         ElseIf decCatActualTotal = 0 And decCatBudgetTotal <> 0 Then
-                            decVariancePercent = -1
+                            decVariancePercent = 1
                         ElseIf decCatBudgetTotal = 0 Then
                             If decCatActualTotal <> 0 Then
-                                decVariancePercent = 1
+                                decVariancePercent = -1
                             Else
                                 decVariancePercent = 0
                             End If
@@ -366,10 +366,10 @@ Partial Public Class BudgetComparisonReportAltSort
                         If Math.Abs(decCatYTDActualTotal) = decCatYTDBudgetTotal Then
                             decYTDVariancePercent = 0
                         ElseIf decCatYTDActualTotal = 0 And decCatYTDBudgetTotal <> 0 Then
-                            decYTDVariancePercent = -1
+                            decYTDVariancePercent = 1
                         ElseIf decCatYTDBudgetTotal = 0 Then
                             If decCatYTDActualTotal <> 0 Then
-                                decYTDVariancePercent = 1
+                                decYTDVariancePercent = -1
                             Else
                                 decYTDVariancePercent = 0
                             End If
@@ -482,10 +482,10 @@ Partial Public Class BudgetComparisonReportAltSort
                 If Math.Abs(decPrimGrandActualTotal) = decPrimGrandBudgetTotal Then
                     decVariancePercent = 0
                 ElseIf decPrimGrandActualTotal = 0 And decPrimGrandBudgetTotal <> 0 Then
-                    decVariancePercent = -1
+                    decVariancePercent = 1
                 ElseIf decPrimGrandBudgetTotal = 0 Then
                     If decPrimGrandActualTotal <> 0 Then
-                        decVariancePercent = 1
+                        decVariancePercent = -1
                     Else
                         decVariancePercent = 0
                     End If
@@ -517,10 +517,10 @@ Partial Public Class BudgetComparisonReportAltSort
                 If Math.Abs(decPrimGrandYTDActualTotal) = decPrimGrandYTDBudgetTotal Then
                     decVariancePercent = 0
                 ElseIf decPrimGrandYTDActualTotal = 0 And decPrimGrandYTDBudgetTotal <> 0 Then
-                    decVariancePercent = -1
+                    decVariancePercent = 1
                 ElseIf decPrimGrandYTDBudgetTotal = 0 Then
                     If decPrimGrandYTDActualTotal <> 0 Then
-                        decVariancePercent = 1
+                        decVariancePercent = -1
                     Else
                         decVariancePercent = 0
                     End If
@@ -803,10 +803,10 @@ Partial Public Class BudgetComparisonReportAltSort
                         If Math.Abs(decCatActualTotal) = decCatBudgetTotal Then
                             decVariancePercent = 0
                         ElseIf decCatActualTotal = 0 And decCatBudgetTotal <> 0 Then
-                            decVariancePercent = -1
+                            decVariancePercent = 1
                         ElseIf decCatBudgetTotal = 0 Then
                             If decCatActualTotal <> 0 Then
-                                decVariancePercent = 1
+                                decVariancePercent = -1
                             Else
                                 decVariancePercent = 0
                             End If
@@ -861,10 +861,10 @@ Partial Public Class BudgetComparisonReportAltSort
                         If Math.Abs(decCatYTDActualTotal) = decCatYTDBudgetTotal Then
                             decVariancePercent = 0
                         ElseIf decCatYTDActualTotal = 0 And decCatYTDBudgetTotal <> 0 Then
-                            decVariancePercent = -1
+                            decVariancePercent = 1
                         ElseIf decCatYTDBudgetTotal = 0 Then
                             If decCatYTDActualTotal <> 0 Then
-                                decVariancePercent = 1
+                                decVariancePercent = -1
                             Else
                                 decVariancePercent = 0
                             End If
@@ -945,10 +945,10 @@ Partial Public Class BudgetComparisonReportAltSort
                     If Math.Abs(decPrimGrandActualTotal) = decPrimGrandBudgetTotal Then
                         decVariancePercent = 0
                     ElseIf decPrimGrandActualTotal = 0 And decPrimGrandBudgetTotal <> 0 Then
-                        decVariancePercent = -1
+                        decVariancePercent = 1
                     ElseIf decPrimGrandBudgetTotal = 0 Then
                         If decPrimGrandActualTotal <> 0 Then
-                            decVariancePercent = 1
+                            decVariancePercent = -1
                         Else
                             decVariancePercent = 0
                         End If
@@ -1000,10 +1000,10 @@ Partial Public Class BudgetComparisonReportAltSort
                     If Math.Abs(decPrimGrandYTDActualTotal) = decPrimGrandYTDBudgetTotal Then
                         decVariancePercent = 0
                     ElseIf decPrimGrandYTDActualTotal = 0 And decPrimGrandYTDBudgetTotal <> 0 Then
-                        decVariancePercent = -1
+                        decVariancePercent = 1
                     ElseIf decPrimGrandYTDBudgetTotal = 0 Then
                         If decPrimGrandYTDActualTotal <> 0 Then
-                            decVariancePercent = 1
+                            decVariancePercent = -1
                         Else
                             decVariancePercent = 0
                         End If
