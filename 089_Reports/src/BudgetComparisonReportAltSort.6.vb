@@ -28,9 +28,9 @@ Partial Public Class BudgetComparisonReportAltSort
             periodBudget = PrimObjIncome.GrandBudgetTotal - PrimObjExpense.GrandBudgetTotal
             periodVariance = PrimObjIncome.GrandVarianceTotal - PrimObjExpense.GrandVarianceTotal
 
-            ' Actual equal to budget, or its negation when budget is positive, shows 0% without
-            ' dividing. For example, actual -500 against budget 500 gives 0%, not -200%.
-            If Math.Abs(periodActual) = periodBudget Then
+            ' Actual equal to budget shows 0% without dividing. For example, actual 500 against
+            ' budget 500 gives 0%, while actual -500 against budget 500 gives -200%.
+            If periodActual = periodBudget Then
                 periodVariancePct = 0
             ElseIf periodActual = 0 And periodBudget <> 0 Then
                 periodVariancePct = -1
@@ -61,7 +61,7 @@ Partial Public Class BudgetComparisonReportAltSort
             YTDVariance = PrimObjIncome.GrandYTDVarianceTotal - PrimObjExpense.GrandYTDVarianceTotal
             ' The YTD percentage follows the same zero and equal-value rules as the period
             ' percentage above.
-            If Math.Abs(YTDActual) = YTDBudget Then
+            If YTDActual = YTDBudget Then
                 YTDVariancePct = 0
             ElseIf YTDActual = 0 And YTDBudget <> 0 Then
                 YTDVariancePct = -1
@@ -149,7 +149,7 @@ Partial Public Class BudgetComparisonReportAltSort
             periodBudget = PrimObjIncome.GrandBudgetTotal - PrimObjExpense.GrandBudgetTotal
             periodVariance = PrimObjIncome.GrandVarianceTotal - PrimObjExpense.GrandVarianceTotal
 
-            If Math.Abs(periodActual) = periodBudget Then
+            If periodActual = periodBudget Then
                 periodVariancePct = 0
             ElseIf periodActual = 0 And periodBudget <> 0 Then
                 periodVariancePct = -1
@@ -203,7 +203,7 @@ Partial Public Class BudgetComparisonReportAltSort
             YTDActual = PrimObjIncome.GrandYTDActualTotal - PrimObjExpense.GrandYTDActualTotal
             YTDBudget = PrimObjIncome.GrandYTDBudgetTotal - PrimObjExpense.GrandYTDBudgetTotal
             YTDVariance = PrimObjIncome.GrandYTDVarianceTotal - PrimObjExpense.GrandYTDVarianceTotal
-            If Math.Abs(YTDActual) = YTDBudget Then
+            If YTDActual = YTDBudget Then
                 YTDVariancePct = 0
             ElseIf YTDActual = 0 And YTDBudget <> 0 Then
                 YTDVariancePct = -1
