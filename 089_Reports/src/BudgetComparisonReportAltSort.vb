@@ -140,7 +140,7 @@ Partial Public Class BudgetComparisonReportAltSort
                 If mPostingStart.Month > mFYMonth Then
                     f = mPostingStart.Month - mFYMonth
                 ElseIf mPostingStart.Month < mFYMonth Then
-                    f = 12 - mFYMonth - 1
+                    f = 0
                 ElseIf mPostingStart.Month = mFYMonth Then
                     f = 0
                 End If
