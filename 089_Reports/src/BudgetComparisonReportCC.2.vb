@@ -91,11 +91,11 @@ Partial Public Class BudgetComparisonReportCC
                     'For the parent yearToDate budget
                     'we have to find the child's budget and add 
                     'it into the parent's budget.
-                    For Each row3 As DataRow In mDSBalances.Tables("ytdBalances").Select("ParentID = " & xNullFunctions.iNull(workRow("AccountID")))
+                    For Each row3 As DataRow In mDSBalances.Tables("ytdBalances").Select("Used IS NULL AND ParentID = " & xNullFunctions.iNull(workRow("AccountID")))
                         ytdBalance += xNullFunctions.decNull(row3("Balance"))
                         iTransactionCount += xNullFunctions.iNull(row3("TransactionCount"))
                         row3("Used") = 1
-                        For Each budgetRow As DataRow In mDSBalances.Tables("YTDBudgeted").Select("Used IS NULL AND AccountID = " & xNullFunctions.iNull(row2("AccountID")))
+                        For Each budgetRow As DataRow In mDSBalances.Tables("YTDBudgeted").Select("Used IS NULL AND AccountID = " & xNullFunctions.iNull(row3("AccountID")))
                             parentYTDBudget += xNullFunctions.decNull(budgetRow("BudgetedAmount"))
                             budgetRow("Used") = 1
                         Next
@@ -195,6 +195,8 @@ Partial Public Class BudgetComparisonReportCC
             'balance so we check to see if the row has been used 
             'before by a parent.  
             For Each workRow As DataRow In mDSBalances.Tables("ytdBalances").Select("Used IS NULL", "CategoryName, AccountNumber")
+                If Not IsDBNull(workRow("Used")) Then Continue For
+                workRow("Used") = 1
                 Dim ytdBalance As Decimal = xNullFunctions.decNull(workRow("Balance"))
                 Dim iTransactionCount As Integer = xNullFunctions.iNull(workRow("TransactionCount"))
                 Dim parentBudget As Decimal = 0.0
@@ -204,9 +206,10 @@ Partial Public Class BudgetComparisonReportCC
                 'parents.  We have to check in the future
                 'if their child is a parent which case we
                 'would add its child in the future.
-                For Each row2 As DataRow In mDSBalances.Tables("ytdBalances").Select("ParentID = " & xNullFunctions.iNull(workRow("AccountID")))
+                For Each row2 As DataRow In mDSBalances.Tables("ytdBalances").Select("Used IS NULL AND ParentID = " & xNullFunctions.iNull(workRow("AccountID")))
                     ytdBalance += xNullFunctions.decNull(row2("Balance"))
                     iTransactionCount += xNullFunctions.iNull(row2("TransactionCount"))
+                    row2("Used") = 1
 
                     ' Unlike the first pass, child budgets here must also match the child's
                     ' CostCenterID.
@@ -234,13 +237,14 @@ Partial Public Class BudgetComparisonReportCC
                     budgetRow("Used") = 1
                 Next
 
-                Dim annualBudget As Integer = 0
+                Dim annualBudget As Decimal = 0.0
                 For Each budgetRow As DataRow In mDSBalances.Tables("AnnualBudget").Select("AccountID = " & xNullFunctions.iNull(workRow("AccountID")))
                     If xNullFunctions.decNull(budgetRow("BudgetedAmount")) <> 0 Then
                         iTransactionCount += 1
                     End If
 
                     annualBudget += xNullFunctions.decNull(budgetRow("BudgetedAmount"))
+                    budgetRow("Used") = "X"
                 Next
 
                 ' This has the same hide rule as the first pass, without the monthly balance.
@@ -284,6 +288,7 @@ Partial Public Class BudgetComparisonReportCC
 
                 Dim ytdBalance As Decimal = 0.0
                 Dim ytdYTDBudget As Decimal = 0.0
+                Dim annualBudget As Decimal = 0.0
 
                 ' The row is marked before summing, so it is never picked up twice within this
                 ' loop.
@@ -320,10 +325,12 @@ Partial Public Class BudgetComparisonReportCC
                     If xNullFunctions.decNull(budgetRow("BudgetedAmount")) <> 0 Then
                         iTransactionCount += 1
                     End If
+
+                    annualBudget += xNullFunctions.decNull(budgetRow("BudgetedAmount"))
                 Next
 
-                ' This check omits the annual amount, unlike the two passes above.
-                If ytdBalance = 0 And parentBudget = 0 And ytdYTDBudget = 0 And iTransactionCount > 0 And bHideZeroBalances Then
+                ' This has the same hide rule as the second pass.
+                If ytdBalance = 0 And parentBudget = 0 And ytdYTDBudget = 0 And iTransactionCount > 0 And annualBudget = 0 And bHideZeroBalances Then
                     iTransactionCount = 0
                 End If
 
