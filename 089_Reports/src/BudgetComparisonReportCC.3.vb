@@ -98,9 +98,8 @@ Partial Public Class BudgetComparisonReportCC
 			Dim drow As DataRow
 
 			For Each drow In mDSBalances.Tables("AnnualBudget").Select("AccountID = " & iNull(ra.AccountID, 1))
-				' This assigns rather than adds. With several budget rows for the account, only
-				' the last one read remains, and no rows are marked Used here.
-				ra.AnnualBudget = decNull(drow("BudgetedAmount"))
+				' This adds every budget row for the account, and no rows are marked Used here.
+				ra.AnnualBudget += decNull(drow("BudgetedAmount"))
 			Next drow
 
 			Return ra
