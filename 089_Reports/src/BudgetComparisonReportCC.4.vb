@@ -139,18 +139,17 @@ Partial Public Class BudgetComparisonReportCC
 
                     Next
                     ' Only period variance columns are counted here. Two or more of them switch to
-                    ' Both, which widens both spanning headings from 3 to 4 columns.
+                    ' Both.
                     If varColumns > 1 Then
                         mVarianceType = BudgetComparisonReport.VarianceTypes.Both
                     End If
 
                     ' The flags are reset so the heading loop can use them as in-run state.
-                    ' Because writeHeadingPer is False at this point, the heading row is written
-                    ' only when a YTD run was found.
+                    ' The heading row is written when a period run or a YTD run was found.
                     writeHeadingPer = False
                     writeHeadingYTD = False
                     Dim writeHeadingSpecial As Boolean = False
-                    If columnStartYTD <> -1 And columnEndYTD <> -1 Then
+                    If (columnStartYTD <> -1 And columnEndYTD <> -1) Or (columnStartPer <> -1 And columnEndPer <> -1) Then
                         writeHeadingSpecial = True
                     End If
 
@@ -160,15 +159,12 @@ Partial Public Class BudgetComparisonReportCC
 
                         For colCnt As Integer = 0 To mURD.VisibleColumnCount - 1
                             Dim writeBlanks As Boolean = True
-                            ' The spanning cell's colspan is always 4 for Both and 3 otherwise. It
-                            ' does not depend on how many columns lie between the start and end
-                            ' indexes.
+                            ' The spanning cell's colspan covers every column from the start index
+                            ' to the end index, inclusive.
                             If colCnt = columnStartPer Then
                                 writeHeadingPer = True
                                 mFile.Append("<td align=""center"" colspan=""")
-                                ' IIf returns Object, so Append writes its string form, "4" or
-                                ' "3".
-                                mFile.Append(IIf(mVarianceType = BudgetComparisonReport.VarianceTypes.Both, 4, 3))
+                                mFile.Append((columnEndPer - columnStartPer + 1).ToString)
                                 mFile.Append(""" ><p class=""BorderAround"">")
                                 mFile.Append(mPostingStart.ToShortDateString)
                                 mFile.Append(" - ")
@@ -183,7 +179,7 @@ Partial Public Class BudgetComparisonReportCC
                             If colCnt = columnStartYTD Then
                                 writeHeadingYTD = True
                                 mFile.Append("<td align=""center"" colspan=""")
-                                mFile.Append(IIf(mVarianceType = BudgetComparisonReport.VarianceTypes.Both, 4, 3))
+                                mFile.Append((columnEndYTD - columnStartYTD + 1).ToString)
                                 mFile.Append(""" ><p class=""BorderAround"">")
                                 ' The YTD heading runs from the fiscal year start, not the posting
                                 ' start, to the posting end.
@@ -218,6 +214,7 @@ Partial Public Class BudgetComparisonReportCC
                     ' A blank column reuses the CSS class of the nearest non-blank column to its
                     ' left. Leading blanks get the class "Blank".
                     Dim columnType As UserReportDefinition.ColumnTypes = UserReportDefinition.ColumnTypes.Blank
+                    mFile.Append("<tr>")
                     For Each ucol As UserReportDefinition.URDCol In mURD.URDVisibleColumns
                         If ucol.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
                             columnType = ucol.ColumnType
