@@ -79,6 +79,7 @@ Partial Public Class BudgetComparisonReportCC
                 Next
                 If hasBal Then
                     'put header category line out
+                    currentColumnType = UserReportDefinition.ColumnTypes.Blank
                     For Each col As UserReportDefinition.URDCol In mURD.URDVisibleColumns
                         ' A Blank column takes the class of the nearest non-blank column to its
                         ' left, so spacer cells are styled like the data they follow.
