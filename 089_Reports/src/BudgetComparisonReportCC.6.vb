@@ -31,10 +31,8 @@ Partial Public Class BudgetComparisonReportCC
             ' recomputed from the net actual and net budget, so it keeps whatever sign rule those
             ' totals use.
             varVarianceTotal = PrimObjIncome.GrandVarianceTotal - PrimObjExpense.GrandVarianceTotal
-            ' Checked first, so an actual equal to its budget shows 0% even when both are zero. It
-            ' also gives 0% when the actual is the negation of a positive budget, such as actual
-            ' -500 against budget 500.
-            If (Math.Abs(varTotal) = varBudgetTotal) Then
+            ' Checked first, so an actual equal to its budget shows 0% even when both are zero.
+            If (varTotal = varBudgetTotal) Then
                 varPercent = 0
             ElseIf varTotal = 0 And varBudgetTotal <> 0 Then
                 varPercent = -1
@@ -59,7 +57,7 @@ Partial Public Class BudgetComparisonReportCC
             varTotal = PrimObjIncome.GrandYTDActualTotal - PrimObjExpense.GrandYTDActualTotal
             varBudgetTotal = PrimObjIncome.GrandYTDBudgetTotal - PrimObjExpense.GrandYTDBudgetTotal
             varVarianceTotal = PrimObjIncome.GrandYTDVarianceTotal - PrimObjExpense.GrandYTDVarianceTotal
-            If (Math.Abs(varTotal) = varBudgetTotal) Then
+            If (varTotal = varBudgetTotal) Then
                 varytdPercent = 0
             ElseIf varTotal = 0 And varBudgetTotal <> 0 Then
                 varytdPercent = -1
@@ -139,7 +137,7 @@ Partial Public Class BudgetComparisonReportCC
             varTotal = PrimObjIncome.GrandActualTotal - PrimObjExpense.GrandActualTotal
             varBudgetTotal = PrimObjIncome.GrandBudgetTotal - PrimObjExpense.GrandBudgetTotal
             varVarianceTotal = PrimObjIncome.GrandVarianceTotal - PrimObjExpense.GrandVarianceTotal
-            If (Math.Abs(varTotal) = varBudgetTotal) Then
+            If (varTotal = varBudgetTotal) Then
                 varPercent = 0
             ElseIf varTotal = 0 And varBudgetTotal <> 0 Then
                 varPercent = -1
@@ -194,7 +192,7 @@ Partial Public Class BudgetComparisonReportCC
             varTotal = PrimObjIncome.GrandYTDActualTotal - PrimObjExpense.GrandYTDActualTotal
             varBudgetTotal = PrimObjIncome.GrandYTDBudgetTotal - PrimObjExpense.GrandYTDBudgetTotal
             varVarianceTotal = PrimObjIncome.GrandYTDVarianceTotal - PrimObjExpense.GrandYTDVarianceTotal
-            If (Math.Abs(varTotal) = varBudgetTotal) Then
+            If (varTotal = varBudgetTotal) Then
                 varytdPercent = 0
             ElseIf varTotal = 0 And varBudgetTotal <> 0 Then
                 varytdPercent = -1
