@@ -40,10 +40,9 @@ Partial Public Class BudgetComparisonReportCC
 
             ' The branch order matters. When actual and budget are both zero this first test
             ' already gives 0%, so the later zero-budget branch only handles a nonzero actual.
-            ' With a positive budget and an actual of either sign equal in size to it, the
-            ' result is 0% whatever the variance is. For example, actual -500 and budget 500
-            ' give 0%.
-            If Math.Abs(netIncome) = netBudget Then
+            ' When actual equals budget the result is 0%. For example, actual 500 and budget
+            ' 500 give 0%.
+            If netIncome = netBudget Then
                 percent = 0
             ElseIf (netIncome = 0 And netBudget <> 0) Then
                 percent = -1
@@ -69,7 +68,7 @@ Partial Public Class BudgetComparisonReportCC
             netBudget = (PrimObjIncome.GrandYTDBudgetTotal - PrimObjExpense.GrandYTDBudgetTotal) + PrimObjResIncome.GrandYTDBudgetTotal - PrimObjResExpense.GrandYTDBudgetTotal
             netVariance = (PrimObjIncome.GrandYTDVarianceTotal - PrimObjExpense.GrandYTDVarianceTotal) + PrimObjResIncome.GrandYTDVarianceTotal - PrimObjResExpense.GrandYTDVarianceTotal
 
-            If Math.Abs(netIncome) = netBudget Then
+            If netIncome = netBudget Then
                 percent = 0
             ElseIf (netIncome = 0 And netBudget <> 0) Then
                 percent = -1
@@ -221,7 +220,7 @@ Partial Public Class BudgetComparisonReportCC
             netVariance = (PrimObjIncome.GrandVarianceTotal - PrimObjExpense.GrandVarianceTotal) + PrimObjResIncome.GrandVarianceTotal - PrimObjResExpense.GrandVarianceTotal
 
 
-            If Math.Abs(netIncome) = netBudget Then
+            If netIncome = netBudget Then
                 percent = 0
             ElseIf (netIncome = 0 And netBudget <> 0) Then
                 percent = -1
@@ -275,7 +274,7 @@ Partial Public Class BudgetComparisonReportCC
             netVariance = (PrimObjIncome.GrandYTDVarianceTotal - PrimObjExpense.GrandYTDVarianceTotal) + PrimObjResIncome.GrandYTDVarianceTotal - PrimObjResExpense.GrandYTDVarianceTotal
 
 
-            If Math.Abs(netIncome) = netBudget Then
+            If netIncome = netBudget Then
                 percent = 0
             ElseIf (netIncome = 0 And netBudget <> 0) Then
                 percent = -1
