@@ -142,6 +142,7 @@ Partial Public Class BudgetComparisonReportCC
             mFYStartDate = FYStartDate
 
             If Not RunHTMLStyleSection(erMsg) Then Return False
+            Dim bReportedAny As Boolean = False
 
             For i As Integer = 0 To mArCCS.Count - 1
                 mCurCCName = mArCCNames(i).ToString()
@@ -173,7 +174,7 @@ Partial Public Class BudgetComparisonReportCC
                     If mPostingStart.Month > mFYMonth Then
                         ccBudgetStartMo2 = mPostingStart.Month - mFYMonth
                     ElseIf mPostingStart.Month < mFYMonth Then
-                        ccBudgetStartMo2 = 12 - mFYMonth - 1
+                        ccBudgetStartMo2 = 0
                     ElseIf mPostingStart.Month = mFYMonth Then
                         ccBudgetStartMo2 = 0
                     End If
@@ -248,11 +249,12 @@ Partial Public Class BudgetComparisonReportCC
                 If hasTransactions Then
                     If Not ParseOutData(mbShowAccountNumber, erMsg) Then Return False
 
-                    ' The page break goes before every reported cost center after index 0, so each
-                    ' one starts on its own page.
-                    If i > 0 And i < mArCCS.Count Then
+                    ' The page break goes before every reported cost center after the first one
+                    ' reported, so each one starts on its own page.
+                    If bReportedAny And i < mArCCS.Count Then
                         mHTML &= "<p class=" & Chr(&H22) & "break" & Chr(&H22) & ">&nbsp;</p>"
                     End If
+                    bReportedAny = True
 
                     If Not RunHTMLReport(erMsg) Then Return False
                 End If
