@@ -1539,15 +1539,17 @@ BEGIN
   END IF;
 END $$;
 
--- WorkFlowAction: "saveworkflowaction" adds or changes a row of WorkFlowActions.
-CREATE OR REPLACE FUNCTION saveworkflowaction(p_actionid integer, p_itemtype integer, p_itemid integer, p_actiontype integer, p_actiondate timestamp, p_persontype integer, p_personid integer, p_notes text, p_gltransactionid integer, p_lineitemid integer, p_userid integer, p_newid integer) RETURNS void
+-- WorkFlowAction: "saveworkflowaction" (@NewID out) adds or changes a row of WorkFlowActions.
+DROP FUNCTION IF EXISTS saveworkflowaction(integer, integer, integer, integer, timestamp, integer, integer, text, integer, integer, integer, integer);
+CREATE OR REPLACE FUNCTION saveworkflowaction(p_actionid integer, p_itemtype integer, p_itemid integer, p_actiontype integer, p_actiondate timestamp, p_persontype integer, p_personid integer, p_notes text, p_gltransactionid integer, p_lineitemid integer, p_userid integer, OUT NewID integer)
 LANGUAGE plpgsql AS $$
 BEGIN
   IF coalesce(p_actionid, 0) > 0 THEN
-    UPDATE WorkFlowActions SET ItemType = p_itemtype, ItemID = p_itemid, ActionType = p_actiontype, ActionDate = p_actiondate, PersonType = p_persontype, PersonID = p_personid, Notes = p_notes, GLTransactionID = p_gltransactionid, LineItemID = p_lineitemid, NewID = p_newid WHERE ActionID = p_actionid;
+    UPDATE WorkFlowActions SET ItemType = p_itemtype, ItemID = p_itemid, ActionType = p_actiontype, ActionDate = p_actiondate, PersonType = p_persontype, PersonID = p_personid, Notes = p_notes, GLTransactionID = p_gltransactionid, LineItemID = p_lineitemid WHERE ActionID = p_actionid;
+    NewID := p_actionid;
   ELSE
-    INSERT INTO WorkFlowActions (ItemType, ItemID, ActionType, ActionDate, PersonType, PersonID, Notes, GLTransactionID, LineItemID, NewID)
-    VALUES (p_itemtype, p_itemid, p_actiontype, p_actiondate, p_persontype, p_personid, p_notes, p_gltransactionid, p_lineitemid, p_newid);
+    INSERT INTO WorkFlowActions (ItemType, ItemID, ActionType, ActionDate, PersonType, PersonID, Notes, GLTransactionID, LineItemID)
+    VALUES (p_itemtype, p_itemid, p_actiontype, p_actiondate, p_persontype, p_personid, p_notes, p_gltransactionid, p_lineitemid) RETURNING ActionID INTO NewID;
   END IF;
 END $$;
 
