@@ -121,7 +121,7 @@ Public Class WorkFlowAction
     ''' </summary>
     Public Sub New(ByVal dr As DataRow)
         mActionID = xNullFunctions.iNull(dr("ActionID"))
-        mItemType = xNullFunctions.iNull(dr("ItemID"))
+        mItemType = xNullFunctions.iNull(dr("ItemType"))
         mItemID = xNullFunctions.iNull(dr("ItemID"))
         mActionType = xNullFunctions.iNull(dr("ActionType"))
         mActionDate = xNullFunctions.dNull(dr("ActionDate"))
@@ -152,7 +152,7 @@ Public Class WorkFlowAction
 
         ' The acting user comes from the global session, not from PersonID.
         iArList.Add(BuildParam.BuildParam(OleDbType.Integer, SharedObjects.Globals.gUsr.RefID, "@UserID"))
-        iArList.Add(BuildParam.BuildParam(OleDbType.Integer, 0, "@NewID"))
+        iArList.Add(BuildParam.BuildParam(OleDbType.Integer, 0, "@NewID", ParameterDirection.Output))
         Return iArList.ToArray(GetType(OleDbParameter))
     End Function
     ''' <summary>
