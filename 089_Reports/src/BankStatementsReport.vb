@@ -202,11 +202,13 @@ Public Class BankStatementsReport
                 LOCKCODE = sNull(dr("LockboxCode"))
             Next
 
-            ' The message appears only when all three values are empty, and the request below is
-            ' still attempted.
-            If LOCKCODE = "" And USERNAME = "" And PWORD = "" Then
+            ' The message appears when no lockbox code is found, and the request below is then
+            ' not attempted.
+            If LOCKCODE = "" Then
                 errMsg = "Unable to find an appropriate lockbox code associated with this account. Union Bank requires an association code in order to retrieve statements."
                 If mDisplayMessages Then MsgBox(errMsg, MsgBoxStyle.Information, gBrandName)
+                erMsg = errMsg
+                Return ""
             End If
 
             Dim STATEMENTPATH As String = gUserSettingsPath & "temp\"
@@ -238,7 +240,7 @@ Public Class BankStatementsReport
 
                     If DT.DownloadObject(statementBLOB, "BankStatements", "ID", "StatementBLOB", statementID, errMsg) Then
                         ' An empty BLOB returns no path and sets no message.
-                        If statementBLOB.Length > 0 Then
+                        If statementBLOB IsNot Nothing AndAlso statementBLOB.Length > 0 Then
                             fs.Write(statementBLOB, 0, statementBLOB.Length)
                             fs.Flush()
                             fs.Close()
@@ -253,6 +255,8 @@ Public Class BankStatementsReport
                             If mDisplayMessages Then MsgBox(errMsg, MsgBoxStyle.Exclamation, "Bank Statement Error")
                         End If
                     End If
+                    If fs IsNot Nothing Then fs.Dispose()
+                    filePath = ""
                 Else
                     errMsg = "Statement could not be found."
                 End If
