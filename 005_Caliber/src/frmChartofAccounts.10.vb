@@ -283,9 +283,9 @@ Partial Public Class frmChartofAccounts
                                     strPassword = DECRYPT64(sNull(r("Password"), , True))
                                     strLockboxCode = sNull(r("LockboxCode"), , True)
                                 Next
-                                ' The message appears only when all three values are empty. Exit
-                                ' Sub still runs the Finally block, so the timing is logged.
-                                If strLockboxCode = "" And strUserName = "" And strPassword = "" Then
+                                ' The message appears when no lockbox code is found. Exit Sub
+                                ' still runs the Finally block, so the timing is logged.
+                                If strLockboxCode = "" Then
                                     MsgBox("The system could Not find and appropriate lockbox code associatiated with this account, Union bank requires an association code in order to retrieve statements.", MsgBoxStyle.Information, AlmeVo.Globals.gBrandName)
                                     Exit Sub
                                 End If
