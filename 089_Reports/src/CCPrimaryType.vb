@@ -110,15 +110,14 @@ Public Class CCPrimaryType
     End Property
 
     ''' <summary>
-    ''' Reads the field directly, so CostCenters must have been read or assigned before this is
-    ''' used.
+    ''' Reads CostCenters, so a type with no cost centers yet totals zero.
     ''' </summary>
     Public ReadOnly Property Total() As Decimal
         Get
             Dim dec As Decimal = 0
             Dim cc As CostCenter
 
-            For Each cc In mCostCenters
+            For Each cc In CostCenters
                 dec += cc.CostCenterTotal
             Next
 
@@ -131,7 +130,7 @@ Public Class CCPrimaryType
             Dim dec As Decimal = 0
             Dim cc As CostCenter
 
-            For Each cc In mCostCenters
+            For Each cc In CostCenters
                 dec += cc.YTDCostCenterTotal
             Next
 
@@ -142,13 +141,13 @@ Public Class CCPrimaryType
 
     ''' <summary>
     ''' True as soon as any cost center has one child account, even if its amounts are zero. Uses
-    ''' the same field as Total.
+    ''' the same list as Total.
     ''' </summary>
     Public ReadOnly Property HasItems() As Boolean
         Get
             Dim cc As CostCenter
             Dim bHas As Boolean = False
-            For Each cc In mCostCenters
+            For Each cc In CostCenters
                 Dim o As Object
                 For Each o In cc.ChildAccounts
                     bHas = True
