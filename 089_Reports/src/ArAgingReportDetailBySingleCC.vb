@@ -34,8 +34,8 @@ Public Class ArAgingReportDetailBySingleCC
     Private mURD As UserReportDefinition = Nothing
     Private ShowCounts As Boolean
     ''' <summary>
-    ''' These counts start at zero only for a new instance. Each render adds to them and nothing
-    ''' resets them.
+    ''' These counts are set back to zero at the start of each render, so each run counts only
+    ''' its own accounts.
     ''' </summary>
     Private countCurrent As Integer
     Private count30 As Integer
@@ -127,6 +127,10 @@ Public Class ArAgingReportDetailBySingleCC
         Try
             Try
                 Dim sb As StringBuilder = New StringBuilder()
+                countCurrent = 0
+                count30 = 0
+                count60 = 0
+                count90 = 0
                 ' mURD is Nothing only after the first constructor, so that path always gets
                 ' the fixed layout.
                 If Not mURD Is Nothing Then
@@ -1034,23 +1038,23 @@ Public Class ArAgingReportDetailBySingleCC
                     sb.Append("</table>")
                     sb.Append(vbCrLf)
                     ' The count script goes after </body>, so the header spans already exist
-                    ' when it runs. It reaches them through the global names browsers give to
-                    ' element ids. When ShowCounts is off, the spans stay empty.
+                    ' when it runs. It looks up each span by id, skipping any span that was not
+                    ' written. When ShowCounts is off, the spans stay empty.
                     If ShowCounts Then
                         sb.Append("</body>")
                         sb.Append("<script type=""text/javascript"" language=""javascript"">")
-                        sb.Append("   sCur.innerText = ' (")
+                        sb.Append("   if (document.getElementById('sCur')) document.getElementById('sCur').innerText = ' (")
                         sb.Append(countCurrent)
                         sb.Append(")';")
 
-                        sb.Append("   s30.innerText = ' (")
+                        sb.Append("   if (document.getElementById('s30')) document.getElementById('s30').innerText = ' (")
                         sb.Append(count30)
                         sb.Append(")';")
 
-                        sb.Append("   s60.innerText = ' (")
+                        sb.Append("   if (document.getElementById('s60')) document.getElementById('s60').innerText = ' (")
                         sb.Append(count60)
                         sb.Append(")';")
-                        sb.Append("   s90.innerText = ' (")
+                        sb.Append("   if (document.getElementById('s90')) document.getElementById('s90').innerText = ' (")
                         sb.Append(count90)
                         sb.Append(")';")
 
