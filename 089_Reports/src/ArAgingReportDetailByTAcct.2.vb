@@ -15,6 +15,10 @@ Partial Public Class ArAgingReportDetailbyTAcct
         Dim timer As Stopwatch = Stopwatch.StartNew()
         Try
             Dim HtmlStr As New StringBuilder
+            countCurrent = 0
+            count30 = 0
+            count60 = 0
+            count90 = 0
 
             Try
                 ' There are two layouts. With a user report definition, the columns, their order
@@ -136,8 +140,8 @@ Partial Public Class ArAgingReportDetailbyTAcct
                     HtmlStr.Append("</tr>")
                     HtmlStr.Append("</thead>")
 
-                    ' The bucket totals and grandTotal start at 0 on every call. countCurrent,
-                    ' count30, count60 and count90 are not set here.
+                    ' The bucket totals and grandTotal start at 0 on every call, as countCurrent,
+                    ' count30, count60 and count90 do above.
                     Dim grandTotal As Decimal = 0
                     Dim grandTotal30 As Decimal = 0
                     Dim grandTotal60 As Decimal = 0
@@ -942,22 +946,22 @@ Partial Public Class ArAgingReportDetailbyTAcct
                     HtmlStr.Append(vbCrLf)
 
                     ' The script is written after the tables so sCur, s30, s60 and s90 already
-                    ' exist when it runs. It reaches them as named-element globals and appends "
-                    ' (n)" after each bucket heading, where n is the number of accounts with a
-                    ' positive line in that bucket.
+                    ' exist when it runs. It looks each one up by id, skipping any that was not
+                    ' written, and appends " (n)" after each bucket heading, where n is the
+                    ' number of accounts with a positive line in that bucket.
                     If ShowCounts Then
                         HtmlStr.Append("</body>")
                         HtmlStr.Append("<script type=""text/javascript"" language=""javascript"">")
-                        HtmlStr.Append("   sCur.innerText = ' (")
+                        HtmlStr.Append("   if (document.getElementById('sCur')) document.getElementById('sCur').innerText = ' (")
                         HtmlStr.Append(countCurrent)
                         HtmlStr.Append(")';")
-                        HtmlStr.Append("   s30.innerText = ' (")
+                        HtmlStr.Append("   if (document.getElementById('s30')) document.getElementById('s30').innerText = ' (")
                         HtmlStr.Append(count30)
                         HtmlStr.Append(")';")
-                        HtmlStr.Append("   s60.innerText = ' (")
+                        HtmlStr.Append("   if (document.getElementById('s60')) document.getElementById('s60').innerText = ' (")
                         HtmlStr.Append(count60)
                         HtmlStr.Append(")';")
-                        HtmlStr.Append("   s90.innerText = ' (")
+                        HtmlStr.Append("   if (document.getElementById('s90')) document.getElementById('s90').innerText = ' (")
                         HtmlStr.Append(count90)
                         HtmlStr.Append(")';")
 
