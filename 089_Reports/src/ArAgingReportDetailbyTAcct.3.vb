@@ -11,6 +11,10 @@ Partial Public Class ArAgingReportDetailbyTAcct
     ''' </summary>
     Public Function RunHTMLReportRental(ByRef erMsg As String) As Boolean
         Dim sb As StringBuilder = New StringBuilder
+        countCurrent = 0
+        count30 = 0
+        count60 = 0
+        count90 = 0
 
         Try
 
@@ -655,18 +659,18 @@ Partial Public Class ArAgingReportDetailbyTAcct
                     sb.Append("</body>")
                     sb.Append("<script type=""text/javascript"" language=""javascript"">")
                     ' The script is written after the table, so the spans already exist when it
-                    ' runs; it reaches them through the browser's global names for element ids.
+                    ' runs; it looks each one up by id, skipping any that was not written.
                     ' The numbers shown are accounts per bucket, not charges.
-                    sb.Append("   sCur.innerText = ' (")
+                    sb.Append("   if (document.getElementById('sCur')) document.getElementById('sCur').innerText = ' (")
                     sb.Append(countCurrent)
                     sb.Append(")';")
-                    sb.Append("   s30.innerText = ' (")
+                    sb.Append("   if (document.getElementById('s30')) document.getElementById('s30').innerText = ' (")
                     sb.Append(count30)
                     sb.Append(")';")
-                    sb.Append("   s60.innerText = ' (")
+                    sb.Append("   if (document.getElementById('s60')) document.getElementById('s60').innerText = ' (")
                     sb.Append(count60)
                     sb.Append(")';")
-                    sb.Append("   s90.innerText = ' (")
+                    sb.Append("   if (document.getElementById('s90')) document.getElementById('s90').innerText = ' (")
                     sb.Append(count90)
                     sb.Append(")';")
                     sb.Append("</script>")
