@@ -30,6 +30,10 @@ Partial Public Class ArAgingReportDetail
     Try
 
       Dim sBuf As New StringBuilder
+      countCurrent = 0
+      count30 = 0
+      count60 = 0
+      count90 = 0
 
       'If we have a UserReportDefinition object use it, otherwise use default html code
       If Not mURD Is Nothing Then
@@ -964,24 +968,25 @@ Partial Public Class ArAgingReportDetail
         sBuf.Append("</table>")
         sBuf.Append(vbNewLine)
 
-        '' append the javascript to update counts if show counts is set
+        '' append the javascript to update counts if show counts is set; it skips any span
+        '' that was not written
         If ShowCounts Then
           sBuf.Append("</body>")
           sBuf.Append("<script type=""text/javascript"" language=""javascript"">")
 
-          sBuf.Append("   sCur.innerText = ' (")
+          sBuf.Append("   if (document.getElementById('sCur')) document.getElementById('sCur').innerText = ' (")
           sBuf.Append(countCurrent)
           sBuf.Append(")';")
 
-          sBuf.Append("   s30.innerText = ' (")
+          sBuf.Append("   if (document.getElementById('s30')) document.getElementById('s30').innerText = ' (")
           sBuf.Append(count30)
           sBuf.Append(")';")
 
-          sBuf.Append("   s60.innerText = ' (")
+          sBuf.Append("   if (document.getElementById('s60')) document.getElementById('s60').innerText = ' (")
           sBuf.Append(count60)
           sBuf.Append(")';")
 
-          sBuf.Append("   s90.innerText = ' (")
+          sBuf.Append("   if (document.getElementById('s90')) document.getElementById('s90').innerText = ' (")
           sBuf.Append(count90)
           sBuf.Append(")';")
 
