@@ -44,6 +44,10 @@ Partial Public Class ArAgingReportDetail
       Try
 
         sHTML = New StringBuilder
+        countCurrent = 0
+        count30 = 0
+        count60 = 0
+        count90 = 0
         If Not mURD Is Nothing Then
           mURD.SortColumns()
           If mURD.ReportName <> "" Then
@@ -776,22 +780,23 @@ Partial Public Class ArAgingReportDetail
 
           ' The counts are only known after every account has been written, so they cannot go into
           ' the header when it is built. Instead this script fills the empty sCur, s30, s60 and
-          ' s90 spans written in the header. The ids must stay identical in both places.
+          ' s90 spans written in the header, skipping any that was not written. The ids must stay
+          ' identical in both places.
           If Me.ShowCounts Then
             sHTML.Append("</body>")
             ' The script is placed after the table so the spans already exist in the document when
             ' it runs.
             sHTML.Append("<script type=""text/javascript"" language=""javascript"">")
-            sHTML.Append("   sCur.innerText = ' (")
+            sHTML.Append("   if (document.getElementById('sCur')) document.getElementById('sCur').innerText = ' (")
             sHTML.Append(countCurrent)
             sHTML.Append(")';")
-            sHTML.Append("   s30.innerText = ' (")
+            sHTML.Append("   if (document.getElementById('s30')) document.getElementById('s30').innerText = ' (")
             sHTML.Append(count30)
             sHTML.Append(")';")
-            sHTML.Append("   s60.innerText = ' (")
+            sHTML.Append("   if (document.getElementById('s60')) document.getElementById('s60').innerText = ' (")
             sHTML.Append(count60)
             sHTML.Append(")';")
-            sHTML.Append("   s90.innerText = ' (")
+            sHTML.Append("   if (document.getElementById('s90')) document.getElementById('s90').innerText = ' (")
             sHTML.Append(count90)
             sHTML.Append(")';")
             sHTML.Append("</script>")
