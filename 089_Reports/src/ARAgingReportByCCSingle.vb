@@ -19,8 +19,8 @@ Public Class ARAgingReportByCCSingle
     Private mIncludePrior As Boolean = True
     Private mIncludeCurrent As Boolean = True
     ''' <summary>
-    ''' Grand totals and per-bucket counts. RunHTMLReport adds to them and nothing in this class
-    ''' resets them.
+    ''' Grand totals and per-bucket counts. RunHTMLReport sets them back to zero and then adds to
+    ''' them.
     ''' </summary>
     Private mTotalCount As Integer = 0
     Private mTotalSum As Decimal = 0
@@ -124,8 +124,7 @@ Public Class ARAgingReportByCCSingle
     '*************************************************************************
     Public Overrides Function RunHTMLReport(ByRef erMsg As String) As Boolean
         ' Writes mHTML from the data that RunReport loaded. The sums and counts are instance
-        ' fields that this method only adds to and never clears. A second call on the same
-        ' instance therefore starts from the totals of the first call.
+        ' fields that this method clears before it adds to them, so each call starts from zero.
         Dim method = System.Reflection.MethodBase.GetCurrentMethod
         LoggingService.MethodTimeLogger.Enter(method, "Shared.Report Execution", True)
         ' Exceptions inside the two layout Try blocks become erMsg and a False return. Only
@@ -139,6 +138,8 @@ Public Class ARAgingReportByCCSingle
                     mHTML = mARCC.ReportHTML
                     Return bRetVal
                 Else
+                    mTotalCount = 0 : mTotalSum = 0 : mCurrSum = 0 : m30Sum1 = 0 : m60Sum = 0 : m90Sum = 0
+                    m30count = 0 : m60count = 0 : m90count = 0 : mCurrcount = 0
                     ' A user definition selects the configurable layout below. Without one,
                     ' control falls through to the fixed layout.
                     If mURD IsNot Nothing Then
@@ -573,21 +574,21 @@ Public Class ARAgingReportByCCSingle
                             sb.Append("</table>")
                             sb.Append(vbNewLine)
                             ' The script follows the table so the spans already exist when it
-                            ' runs. It reaches them by their ids used as global names, which
-                            ' browsers expose for elements with an id.
+                            ' runs. It looks each one up by id, skipping any that was not
+                            ' written.
                             If ShowCounts Then
                                 sb.Append("</body>")
                                 sb.Append("<script type=""text/javascript"" language=""javascript"">")
-                                sb.Append("   sCur.innerText = ' (")
+                                sb.Append("   if (document.getElementById('sCur')) document.getElementById('sCur').innerText = ' (")
                                 sb.Append(mCurrcount)
                                 sb.Append(")';")
-                                sb.Append("   s30.innerText = ' (")
+                                sb.Append("   if (document.getElementById('s30')) document.getElementById('s30').innerText = ' (")
                                 sb.Append(m30count)
                                 sb.Append(")';")
-                                sb.Append("   s60.innerText = ' (")
+                                sb.Append("   if (document.getElementById('s60')) document.getElementById('s60').innerText = ' (")
                                 sb.Append(m60count)
                                 sb.Append(")';")
-                                sb.Append("   s90.innerText = ' (")
+                                sb.Append("   if (document.getElementById('s90')) document.getElementById('s90').innerText = ' (")
                                 sb.Append(m90count)
                                 sb.Append(")';")
                                 sb.Append("</script>")
