@@ -25,6 +25,10 @@ Partial Public Class ARAgingDetailByPC
     ''' </summary>
     Public Function RunHTMLReportRental(ByRef erMsg As String) As Boolean
 
+        countCurrent = 0
+        count30 = 0
+        count60 = 0
+        count90 = 0
         Try
             ' With a report definition, columns, sort and owner filters come from mURD. Without
             ' one, a fixed eight-column layout is written.
@@ -629,16 +633,16 @@ Partial Public Class ARAgingDetailByPC
                 cHTML.Append("</table>" & vbCrLf)
 
                 ' The script is written after the tables so the sCur, s30, s60 and s90 spans
-                ' already exist when it runs. It reaches them through element ids exposed as
-                ' global names.
+                ' already exist when it runs. It looks each one up by id, skipping any that was
+                ' not written.
                 If ShowCounts Then
                     cHTML.Append("</body>" & vbCrLf)
 
                     cHTML.Append("<script type=""text/javascript"" language=""javascript"">" & vbCrLf)
-                    cHTML.Append("   sCur.innerText = ' (" & countCurrent & ")';" & vbCrLf)
-                    cHTML.Append("   s30.innerText = ' (" & count30 & ")';" & vbCrLf)
-                    cHTML.Append("   s60.innerText = ' (" & count60 & ")';" & vbCrLf)
-                    cHTML.Append("   s90.innerText = ' (" & count90 & ")';" & vbCrLf)
+                    cHTML.Append("   if (document.getElementById('sCur')) document.getElementById('sCur').innerText = ' (" & countCurrent & ")';" & vbCrLf)
+                    cHTML.Append("   if (document.getElementById('s30')) document.getElementById('s30').innerText = ' (" & count30 & ")';" & vbCrLf)
+                    cHTML.Append("   if (document.getElementById('s60')) document.getElementById('s60').innerText = ' (" & count60 & ")';" & vbCrLf)
+                    cHTML.Append("   if (document.getElementById('s90')) document.getElementById('s90').innerText = ' (" & count90 & ")';" & vbCrLf)
                     cHTML.Append("</script>" & vbCrLf)
 
                     cHTML.Append("</html>" & vbCrLf)
