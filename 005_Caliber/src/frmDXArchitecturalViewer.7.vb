@@ -178,7 +178,7 @@ Partial Public Class frmDXArchitecturalViewer
                 BuildParam.BuildParam(OleDbType.Integer, ArchitecturalID, "@ArchitecturalID")}.ToArray(GetType(OleDbParameter))
             If Not DT.ExecuteSPFill("[LoadArchitecturalStepActions]", params, "AA", ds, sSQL) Then
                 MsgBox(sSQL, MsgBoxStyle.Information, gBrandName)
-                strHTML = CStr(False)
+                strHTML = "&nbsp;"
             Else
 
 
@@ -241,6 +241,7 @@ Partial Public Class frmDXArchitecturalViewer
             ' order, and _ShowNonBoardOK decides which notes come back.
             Dim sSQL As String = "EXEC [GetViewerLogNotes] " & iNull(Type) & ", " & iNull(ArchitecturalID) & ", " & bNull(_ShowNonBoardOK)
             DT.SelectFill(sSQL, "Notes", ds, sMessage)
+            If ds.Tables("Notes") Is Nothing Then Return "&nbsp;"
 
             ' The table is opened only when there are rows, matching the close below.
             If ds.Tables("Notes").Rows.Count > 0 Then _
