@@ -49,6 +49,7 @@ Partial Public Class frmDXMaintenanceViewer
 
             sSQL = "EXEC [GetViewerLogNotes] " & iNull(Type, 1) & ", " & iNull(ProblemID, 1) & ", " & bNull(_ShowNonBoardOK, 1)
             DT.SelectFill(sSQL, "Notes", ProblemNotesDataSet, sError)
+            If ProblemNotesDataSet.Tables("Notes") Is Nothing Then Return "&nbsp;"
             ' The opening and closing table tags are guarded by the same row count, so they always
             ' come as a pair.
             If ProblemNotesDataSet.Tables("Notes").Rows.Count > 0 Then
