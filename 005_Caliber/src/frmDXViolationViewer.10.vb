@@ -32,6 +32,7 @@ Partial Public Class frmDXViolationViewer
             ' in that order.
             SQL = ("EXEC [GetViewerLogNotes] " & xNullFunctions.iNull(Type, 1, True) & ", " & xNullFunctions.iNull(ViolationID, 1, True) & ", " & xNullFunctions.bNull(_ShowNonBoardOK, 1, True))
             Globals.DT.SelectFill(SQL, "Notes", ds, s)
+            If ds.Tables("Notes") Is Nothing Then Return "&nbsp;"
 
             If ds.Tables("Notes").Rows.Count > 0 Then
                 sb.Append("<table border=""0"" width=""100%"" cellspacing=""0"" style=""color:#000000; font-size:9pt;"">")
