@@ -847,6 +847,7 @@ Public Class MaintenanceReport
         Dim ds As New DataSet
         Dim SelectCmd As String = "EXEC [GetViewerLogNotes] " & xNullFunctions.iNull(Type, 1, True) & ", " & xNullFunctions.iNull(ProblemID, 1, True) & ", " & xNullFunctions.bNull(_ShowNonBoardOK, 1, True)
         Globals.DT.SelectFill(SelectCmd, "Notes", ds, sCmd)
+        If ds.Tables("Notes") Is Nothing Then Return "&nbsp;"
 
         If ds.Tables("Notes").Rows.Count > 0 Then
             mstrNotes &= "<table border=""0"" width=""100%"" cellspacing=""0"" style=""color:#000000; font-size:9pt;"">" & vbCrLf
