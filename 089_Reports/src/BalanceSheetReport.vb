@@ -17,8 +17,8 @@ Public Class BalanceSheetReport
   Private mNetIncomeLabel As String = "Net Income"
   Private mRELabel As String = "Retained Earnings"
   ''' <summary>
-  ''' These four are filled by ParseOutData, kept with the stored sign and multiplied by -1 when
-  ''' printed.
+  ''' These four are set to zero and filled by ParseOutData on each run, kept with the stored
+  ''' sign and multiplied by -1 when printed.
   ''' </summary>
   Private mOperatingNetIncome As Decimal = 0
   Private mReserveNetIncome As Decimal = 0
@@ -193,6 +193,11 @@ Public Class BalanceSheetReport
 
       mAssets = New PrimaryType("Assets")
       mLiabilities = New PrimaryType("Liabilities & Equity")
+
+      mOperatingNetIncome = 0
+      mReserveNetIncome = 0
+      mOperatingRENetIncome = 0
+      mReserveRENetIncome = 0
 
       Dim calcREAccount As Category = Nothing
       Dim calcReserveREAccount As Category = Nothing
