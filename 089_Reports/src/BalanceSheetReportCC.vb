@@ -25,8 +25,8 @@ Inherits ReportBase
 
     ''' <summary>
     ''' These are grand totals across all cost centers, in the sign the balances are stored with.
-    ''' They start at zero only here, and ParseOutData only adds to them, apart from the fold at
-    ''' 335.
+    ''' ParseOutData sets them to zero at the start of each run and then adds to them, apart from
+    ''' the fold at 335.
     ''' </summary>
     Private mOperatingNetIncome As Decimal = 0D
     Private mOperatingRENetIncome As Decimal = 0D
@@ -195,6 +195,11 @@ Inherits ReportBase
 
             mAssets = New CCPrimaryType("Assets")
             mLiabilities = New CCPrimaryType("Liabilities & Equity")
+
+            mOperatingNetIncome = 0D
+            mOperatingRENetIncome = 0D
+            mReserveNetIncome = 0D
+            mReserveRENetIncome = 0D
             Dim arCCIDs As New ArrayList
             Dim tmpCC As CostCenter
 
