@@ -1316,14 +1316,17 @@ RETURNS TABLE (FYStartDate timestamp) LANGUAGE sql STABLE AS $$
   SELECT make_date(b.Year, COALESCE(NULLIF(c.FYStartMonth, 0), 1), 1)::timestamp FROM Budgets b JOIN Clients c ON c.ClientID = b.ClientID WHERE b.BudgetID = p_budgetid
 $$;
 
--- BudgetActualComparison: a budget's annual amount by account.
+-- BudgetActualComparison: a budget's annual amount by account, with the account's category.
+DROP FUNCTION IF EXISTS RPT_LoadBudgetDetail(integer);
 CREATE OR REPLACE FUNCTION RPT_LoadBudgetDetail(p_budgetid integer)
-RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, DisplayOrder integer, BudgetedAmount numeric(19,4))
+RETURNS TABLE (AccountID integer, AccountNumber varchar, AccountName varchar, AccountType varchar, ParentID integer, DisplayOrder integer,
+               CategoryName varchar, BudgetedAmount numeric(19,4))
 LANGUAGE sql STABLE AS $$
-  SELECT a.AccountID, a.AccountNumber::varchar, a.AccountName::varchar, t.AccountType::varchar, COALESCE(a.ParentID, 0), a.DisplayOrder, sum(b.BudgetedAmount)
+  SELECT a.AccountID, a.AccountNumber::varchar, a.AccountName::varchar, t.AccountType::varchar, COALESCE(a.ParentID, 0), a.DisplayOrder,
+         ac.CategoryName::varchar, sum(b.BudgetedAmount)
   FROM rep_budget_amounts(NULL, NULL, 0, 11, 0, p_budgetid) b JOIN Accounts a ON a.AccountID = b.AccountID
-  LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID
-  GROUP BY 1, 2, 3, 4, 5, 6 ORDER BY a.AccountNumber;
+  LEFT JOIN AccountTypes t ON t.AccountTypeID = a.AccountTypeID LEFT JOIN AccountCategories ac ON ac.AcctCategoryID = a.AcctCategoryID
+  GROUP BY 1, 2, 3, 4, 5, 6, 7 ORDER BY a.AccountNumber;
 $$;
 
 -- AnnualBudgetReport: the client's income and expense accounts, the cost centers its budget of a year
