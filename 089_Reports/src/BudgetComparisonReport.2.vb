@@ -60,11 +60,11 @@ Partial Public Class BudgetComparisonReport
 					YTDBalance += xNullFunctions.decNull(objYTDRow("Balance"))
 					accountCount += xNullFunctions.iNull(objYTDRow("TransactionCount"))
 					objYTDRow("Used") = 1
-					For Each objYTDKidRow As DataRow In mDSBalances.Tables("ytdBalances").Select("ParentID = " & xNullFunctions.iNull(objRow("AccountID")))
+					For Each objYTDKidRow As DataRow In mDSBalances.Tables("ytdBalances").Select("Used IS NULL AND ParentID = " & xNullFunctions.iNull(objRow("AccountID")))
 						YTDBalance += xNullFunctions.decNull(objYTDKidRow("Balance"))
 						accountCount += xNullFunctions.iNull(objYTDKidRow("TransactionCount"))
 						objYTDKidRow("Used") = 1
-						For Each objBudget As DataRow In mDSBalances.Tables("YTDBudgeted").Select("Used IS NULL AND AccountID = " & xNullFunctions.iNull(objYTDRow("AccountID")))
+						For Each objBudget As DataRow In mDSBalances.Tables("YTDBudgeted").Select("Used IS NULL AND AccountID = " & xNullFunctions.iNull(objYTDKidRow("AccountID")))
 							YTDBudget += xNullFunctions.decNull(objBudget("BudgetedAmount"))
 							objBudget("Used") = 1
 						Next
