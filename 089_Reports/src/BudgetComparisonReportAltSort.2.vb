@@ -91,7 +91,7 @@ Partial Public Class BudgetComparisonReportAltSort
 
 						' Tables lookup ignores case when only one table matches, so "YTDBudgeted"
 						' finds "ytdBudgeted".
-						For Each drYTDBudgeted As DataRow In mDSBalances.Tables("YTDBudgeted").Select("Used IS NULL AND AccountID = " & iNull(drYTDAllMonths("AccountID")))
+						For Each drYTDBudgeted As DataRow In mDSBalances.Tables("YTDBudgeted").Select("Used IS NULL AND AccountID = " & iNull(drChildAcct("AccountID")))
 							ytdBudget += decNull(drYTDBudgeted("BudgetedAmount"))
 							drYTDBudgeted("Used") = 1
 						Next drYTDBudgeted
@@ -257,7 +257,7 @@ Partial Public Class BudgetComparisonReportAltSort
 					Dim nBudget As Decimal = 0
 					Dim ytdBudgetCC As Decimal = 0
 
-					For Each drBalances As DataRow In mDSBalances.Tables("ytdBalances").Select("ParentID = " & iNull(drAnnualAccount("AccountID")))
+					For Each drBalances As DataRow In mDSBalances.Tables("ytdBalances").Select("Used IS NULL AND ParentID = " & iNull(drAnnualAccount("AccountID")))
 						nBalance += decNull(drBalances("Balance"))
 						nTransactionCount += iNull(drBalances("TransactionCount"))
 
