@@ -296,7 +296,7 @@ Partial Public Class BudgetComparisonReportCC
 
                 ' parentRow holds the account's child rows in ytdBalances. Their balances and
                 ' budgets roll up into this account.
-                For Each parentRow As DataRow In mDSBalances.Tables("ytdBalances").Select("ParentID = " & xNullFunctions.iNull(workRow("AccountID")))
+                For Each parentRow As DataRow In mDSBalances.Tables("ytdBalances").Select("Used IS NULL AND ParentID = " & xNullFunctions.iNull(workRow("AccountID")))
                     ytdBalance += xNullFunctions.decNull(parentRow("Balance"))
                     iTransactionCount += xNullFunctions.iNull(parentRow("TransactionCount"))
 
