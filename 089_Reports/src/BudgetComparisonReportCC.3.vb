@@ -83,7 +83,7 @@ Partial Public Class BudgetComparisonReportCC
 
 	End Function
 
-	Private Function CreateYTDChildAccount(ByVal dr As DataRow, ByVal totBalance As Decimal, ByVal budgetedBal As Decimal, ByVal YTDBudgetedBal As Integer, ByVal bShowAccountNumber As Boolean) As Common_Objects.ReportAccount
+	Private Function CreateYTDChildAccount(ByVal dr As DataRow, ByVal totBalance As Decimal, ByVal budgetedBal As Decimal, ByVal YTDBudgetedBal As Decimal, ByVal bShowAccountNumber As Boolean) As Common_Objects.ReportAccount
 
 		Try
 			Dim ra As New Common_Objects.ReportAccount(bShowAccountNumber)
