@@ -482,7 +482,7 @@ Partial Public Class BudgetComparisonReport
                             dVariancePercent = 1
                         ElseIf dBudgetTotal = 0 Then
                             If dActualTotal <> 0 Then
-                                dVariancePercent = 1
+                                dVariancePercent = -1
                             Else
                                 dVariancePercent = 0
                             End If
@@ -511,10 +511,10 @@ Partial Public Class BudgetComparisonReport
                         If System.Math.Abs(dYTDActualTotal) = dYTDBudgetTotal Then
                             dYTDVariancePercent = 0
                         ElseIf dYTDActualTotal = 0 And dYTDBudgetTotal <> 0 Then
-                            dYTDVariancePercent = -1
+                            dYTDVariancePercent = 1
                         ElseIf dYTDBudgetTotal = 0 Then
                             If dYTDActualTotal <> 0 Then
-                                dYTDVariancePercent = 1
+                                dYTDVariancePercent = -1
                             Else
                                 dYTDVariancePercent = 0
                             End If
@@ -753,10 +753,10 @@ Partial Public Class BudgetComparisonReport
                 If System.Math.Abs(dGrandActualTotal) = dGrandBudgetTotal Then
                     dVariancePercent = 0
                 ElseIf dGrandActualTotal = 0 And dGrandBudgetTotal <> 0 Then
-                    dVariancePercent = -1
+                    dVariancePercent = 1
                 ElseIf dGrandBudgetTotal = 0 Then
                     If dGrandActualTotal <> 0 Then
-                        dVariancePercent = 1
+                        dVariancePercent = -1
                     Else
                         dVariancePercent = 0
                     End If
@@ -790,10 +790,10 @@ Partial Public Class BudgetComparisonReport
                 If System.Math.Abs(dGrandYTDActualTotal) = dGrandYTDBudgetTotal Then
                     dYTDVariancePercent = 0
                 ElseIf dGrandYTDActualTotal = 0 And dGrandYTDBudgetTotal <> 0 Then
-                    dYTDVariancePercent = -1
+                    dYTDVariancePercent = 1
                 ElseIf dGrandYTDBudgetTotal = 0 Then
                     If dGrandYTDActualTotal <> 0 Then
-                        dYTDVariancePercent = 1
+                        dYTDVariancePercent = -1
                     Else
                         dYTDVariancePercent = 0
                     End If
@@ -1260,10 +1260,10 @@ Partial Public Class BudgetComparisonReport
                         If System.Math.Abs(dActualTotal) = dBudgetTotal Then
                             dVariancePercent = 0
                         ElseIf dActualTotal = 0 And dBudgetTotal <> 0 Then
-                            dVariancePercent = -1
+                            dVariancePercent = 1
                         ElseIf dBudgetTotal = 0 Then
                             If dActualTotal <> 0 Then
-                                dVariancePercent = 1
+                                dVariancePercent = -1
                             Else
                                 dVariancePercent = 0
                             End If
@@ -1336,10 +1336,10 @@ Partial Public Class BudgetComparisonReport
                         If System.Math.Abs(dYTDActualTotal) = dYTDBudgetTotal Then
                             dYTDVariancePercent = 0
                         ElseIf dYTDActualTotal = 0 And dYTDBudgetTotal <> 0 Then
-                            dYTDVariancePercent = -1
+                            dYTDVariancePercent = 1
                         ElseIf dYTDBudgetTotal = 0 Then
                             If dYTDActualTotal <> 0 Then
-                                dYTDVariancePercent = 1
+                                dYTDVariancePercent = -1
                             Else
                                 dYTDVariancePercent = 0
                             End If
@@ -1450,10 +1450,10 @@ Partial Public Class BudgetComparisonReport
                     If System.Math.Abs(dGrandActualTotal) = dGrandBudgetTotal Then
                         dVariancePercent = 0
                     ElseIf dGrandActualTotal = 0 And dGrandBudgetTotal <> 0 Then
-                        dVariancePercent = -1
+                        dVariancePercent = 1
                     ElseIf dGrandBudgetTotal = 0 Then
                         If dGrandActualTotal <> 0 Then
-                            dVariancePercent = 1
+                            dVariancePercent = -1
                         Else
                             dVariancePercent = 0
                         End If
@@ -1522,10 +1522,10 @@ Partial Public Class BudgetComparisonReport
                     If System.Math.Abs(dGrandYTDActualTotal) = dGrandYTDBudgetTotal Then
                         dYTDVariancePercent = 0
                     ElseIf dGrandYTDActualTotal = 0 And dGrandYTDBudgetTotal <> 0 Then
-                        dYTDVariancePercent = -1
+                        dYTDVariancePercent = 1
                     ElseIf dGrandYTDBudgetTotal = 0 Then
                         If dGrandYTDActualTotal <> 0 Then
-                            dYTDVariancePercent = 1
+                            dYTDVariancePercent = -1
                         Else
                             dYTDVariancePercent = 0
                         End If
