@@ -1234,7 +1234,7 @@ Partial Public Class BudgetComparisonReportAltSort
                                         VariancePercent = 1
                                     ElseIf ExpenseYTDBudget = 0 Then
                                         If ExpenseYTDActual <> 0 Then
-                                            VariancePercent = 1
+                                            VariancePercent = -1
                                         Else
                                             VariancePercent = 0.00
                                         End If
@@ -2107,7 +2107,7 @@ Partial Public Class BudgetComparisonReportAltSort
                                         VariancePercent = 1
                                     ElseIf ExpenseBudget = 0 Then
                                         If ExpenseActual <> 0 Then
-                                            VariancePercent = 1
+                                            VariancePercent = -1
                                         Else
                                             VariancePercent = 0.00
                                         End If
@@ -2148,7 +2148,7 @@ Partial Public Class BudgetComparisonReportAltSort
                                         VariancePercent = 1
                                     ElseIf ExpenseYTDBudget = 0 Then
                                         If ExpenseYTDActual <> 0 Then
-                                            VariancePercent = 1
+                                            VariancePercent = -1
                                         Else
                                             VariancePercent = 0.00
                                         End If
