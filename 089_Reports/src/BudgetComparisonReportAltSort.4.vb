@@ -177,10 +177,9 @@ Partial Public Class BudgetComparisonReportAltSort
                             curPerExp = True
                             sbydHTML.Append("<td align=""center"" colspan=""")
                             ' The banner replaces every position from iCurPerStart through
-                            ' iCurPerEnd, but spans End - Start columns, plus one when both
-                            ' variance columns are shown. Example: start 2 and end 5 collapse
-                            ' four positions into one cell spanning 3, or 4 with Both.
-                            sbydHTML.Append(iCurPerEnd - iCurPerStart + IIf(mVarianceType = VarianceTypes.Both, 1, 0))
+                            ' iCurPerEnd and spans them all. Example: start 2 and end 5
+                            ' collapse four positions into one cell spanning 4.
+                            sbydHTML.Append(iCurPerEnd - iCurPerStart + 1)
                             sbydHTML.Append(""" ><p class=""BorderAround"">")
                             sbydHTML.Append(mPostingStart.ToShortDateString)
                             sbydHTML.Append(" - ")
@@ -199,9 +198,8 @@ Partial Public Class BudgetComparisonReportAltSort
                             YTDExp = True
                             sbydHTML.Append("<td align=""center"" colspan=""")
                             ' Same span rule as the period banner. For a YTD run at positions
-                            ' 7 to 9, three positions become one cell spanning 2, or 3 with
-                            ' Both.
-                            sbydHTML.Append(iYTDEnd - iYTDStart + IIf(mVarianceType = VarianceTypes.Both, 1, 0))
+                            ' 7 to 9, three positions become one cell spanning 3.
+                            sbydHTML.Append(iYTDEnd - iYTDStart + 1)
                             sbydHTML.Append(""" ><p class=""BorderAround"">")
                             ' The YTD banner runs from the fiscal-year start to the posting
                             ' end, while the period banner uses the posting start.
