@@ -172,11 +172,11 @@ Partial Public Class BudgetComparisonReport
                     InFY = False
                     Dim footerFY As Boolean = False
                     ' FYEnd is set whenever FYStart is, so this is true exactly when a
-                    ' year-to-date run exists.
-                    If (FYStart <> -1 And FYEnd <> -1) Then footerFY = True
+                    ' year-to-date run or a period run exists.
+                    If (FYStart <> -1 And FYEnd <> -1) Or PeriodStart <> -1 Then footerFY = True
 
-                    ' InPeriod is always False here, so the band row is written only when a
-                    ' year-to-date run was found. A period run on its own does not produce it.
+                    ' InPeriod is always False here, so the band row is written when a
+                    ' year-to-date run or a period run was found.
                     If InPeriod = True Or footerFY = True Then
                         html.Append("<tr>")
                         html.Append(ControlChars.NewLine)
@@ -188,10 +188,9 @@ Partial Public Class BudgetComparisonReport
                             If i = PeriodStart Then
                                 InPeriod = True
                                 html.Append("<td align=""center"" colspan=""")
-                                ' The span is the index distance, plus one more column when
-                                ' both variance columns are shown. In the example above this
-                                ' is (4 - 1) + 1 = 4.
-                                html.Append((PeriodEnd - PeriodStart) + IIf(mVarianceType = VarianceTypes.Both, 1, 0))
+                                ' The span covers every column of the run. In the example
+                                ' above this is (4 - 1) + 1 = 4.
+                                html.Append((PeriodEnd - PeriodStart) + 1)
                                 html.Append(""" ><p class=""BorderAround"">")
                                 html.Append(mPostingStart.ToShortDateString())
                                 html.Append(" - ")
@@ -208,7 +207,7 @@ Partial Public Class BudgetComparisonReport
                             If i = FYStart Then
                                 InFY = True
                                 html.Append("<td align=""center"" colspan=""")
-                                html.Append((FYEnd - FYStart) + IIf(mVarianceType = VarianceTypes.Both, 1, 0))
+                                html.Append((FYEnd - FYStart) + 1)
                                 html.Append(""" ><p class=""BorderAround"">")
                                 ' The year-to-date band runs from the fiscal-year start to the
                                 ' end of the posting period.
@@ -244,6 +243,7 @@ Partial Public Class BudgetComparisonReport
                     ' left, so it shares that column's style. A blank column with no such
                     ' column before it gets the class name Blank.
                     Dim lastCtype As UserReportDefinition.ColumnTypes = UserReportDefinition.ColumnTypes.Blank
+                    html.Append("<tr>")
                     For Each uc As UserReportDefinition.URDCol In mURD.URDVisibleColumns
                         If uc.Include Then
                             If uc.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
