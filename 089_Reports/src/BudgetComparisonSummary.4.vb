@@ -169,12 +169,11 @@ Partial Public Class BudgetComparisonSummary
                 PeriodDateColProcessed = False
                 YTDDateColProcessed = False
                 bothPeriodYTDColumnsExist = False
-                If symStart <> -1 And symStartYTD <> -1 Then
+                If symStart <> -1 Or symStartYTD <> -1 Then
                     bothPeriodYTDColumnsExist = True
                 End If
                 ' PeriodDateColProcessed is False at this point, so the band row is written
-                ' only when the layout holds both a period group and a YTD group. A layout
-                ' with just one of them gets no date band.
+                ' when the layout holds a period group or a YTD group.
                 If PeriodDateColProcessed Or bothPeriodYTDColumnsExist Then
                     colBldr.Append("<tr>")
                     colBldr.Append(vbCrLf)
@@ -185,7 +184,7 @@ Partial Public Class BudgetComparisonSummary
                         Dim bContinueWithDateColumn As Boolean = True
                         If i = symStart Then
                             PeriodDateColProcessed = True
-                            colBldr.Append("<td align=""center"" colspan=""" & ((symEnd - symStart) + IIf(mVarianceType = VarianceTypes.Both, 1, 0)).ToString & """ >" & "<p class=""BorderAround"">")
+                            colBldr.Append("<td align=""center"" colspan=""" & ((symEnd - symStart) + 1).ToString & """ >" & "<p class=""BorderAround"">")
                             colBldr.Append(mPostingStart.ToShortDateString)
                             colBldr.Append(" - ")
                             colBldr.Append(mPostingEnd.ToShortDateString)
@@ -202,7 +201,7 @@ Partial Public Class BudgetComparisonSummary
 
                         If i = symStartYTD Then
                             YTDDateColProcessed = True
-                            colBldr.Append("<td align=""center"" colspan=""" & ((symEndYTD - symStartYTD) + IIf(mVarianceType = VarianceTypes.Both, 1, 0)).ToString & """ >" & "<p class=""BorderAround"">")
+                            colBldr.Append("<td align=""center"" colspan=""" & ((symEndYTD - symStartYTD) + 1).ToString & """ >" & "<p class=""BorderAround"">")
                             ' The YTD band runs from the fiscal-year start to the end of the
                             ' posting period, not from mPostingStart.
                             colBldr.Append(mFYStartDate.ToShortDateString)
@@ -240,6 +239,7 @@ Partial Public Class BudgetComparisonSummary
                 ' takes the class of the data column before it. Blanks before any data column
                 ' get the Blank class.
                 lastColHead = UserReportDefinition.ColumnTypes.Blank
+                colBldr.Append("<tr>")
                 For Each xCol As UserReportDefinition.URDCol In mURD.URDVisibleColumns
                     If xCol.Include Then
                         If xCol.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
