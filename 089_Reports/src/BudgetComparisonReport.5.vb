@@ -112,6 +112,7 @@ Partial Public Class BudgetComparisonReport
                 ' totals.
                 If dataExists Then
 
+                    lastColumnType = UserReportDefinition.ColumnTypes.Blank
                     For Each col As UserReportDefinition.URDCol In mURD.URDVisibleColumns
 
                         ' A blank column takes the type of the nearest non-blank column to its
