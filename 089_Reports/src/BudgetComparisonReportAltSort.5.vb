@@ -98,6 +98,7 @@ Partial Public Class BudgetComparisonReportAltSort
                     ' The heading row has one cell per visible column so it lines up with the
                     ' account rows. Only the Accounts column gets the category name; the
                     ' others get a nonbreaking space.
+                    varColumnType = UserReportDefinition.ColumnTypes.Blank
                     For Each col As UserReportDefinition.URDCol In mURD.URDVisibleColumns
                         If col.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
                             varColumnType = col.ColumnType
