@@ -34,9 +34,9 @@ Partial Public Class BudgetComparisonReport
             VarianceBudget = (PrimObjIncome.GrandBudgetTotal - PrimObjExpense.GrandBudgetTotal)
             VarianceAmount = (PrimObjIncome.GrandVarianceTotal - PrimObjExpense.GrandVarianceTotal)
             'Handle zeros manually to avoid errors
-            If Math.Abs(VarianceActual) = VarianceBudget Then
-                ' An actual equal in size to a non-negative budget shows 0%. A zero actual with a
-                ' zero budget also lands here, because Abs(0) = 0.
+            If VarianceActual = VarianceBudget Then
+                ' An actual equal to its budget shows 0%. A zero actual with a zero budget also
+                ' lands here.
                 TotalPercent = 0
             ElseIf VarianceActual = 0 And VarianceBudget <> 0 Then
                 ' A zero actual against a non-zero budget is shown as a 100% shortfall, -1.
@@ -71,7 +71,7 @@ Partial Public Class BudgetComparisonReport
             Dim TotalYTDPercent As Decimal = Nothing
             Dim sTotalYTDPercent As String = ""
             'Handle zeros manually to avoid errors
-            If Math.Abs(VarianceActual) = VarianceBudget Then
+            If VarianceActual = VarianceBudget Then
                 TotalYTDPercent = 0
             ElseIf VarianceActual = 0 And VarianceBudget <> 0 Then
                 TotalYTDPercent = -1
@@ -212,7 +212,7 @@ Partial Public Class BudgetComparisonReport
             VarianceBudget = (PrimObjIncome.GrandBudgetTotal - PrimObjExpense.GrandBudgetTotal)
             VarianceAmount = (PrimObjIncome.GrandVarianceTotal - PrimObjExpense.GrandVarianceTotal)
             'Handle zeros manually to avoid errors
-            If Math.Abs(VarianceActual) = VarianceBudget Then
+            If VarianceActual = VarianceBudget Then
                 TotalPercent = 0
             ElseIf VarianceActual = 0 And VarianceBudget <> 0 Then
                 TotalPercent = -1
@@ -270,7 +270,7 @@ Partial Public Class BudgetComparisonReport
             VarianceAmount = (PrimObjIncome.GrandYTDVarianceTotal - PrimObjExpense.GrandYTDVarianceTotal)
 
             'Handle zeros manually to avoid errors
-            If Math.Abs(VarianceActual) = VarianceBudget Then
+            If VarianceActual = VarianceBudget Then
                 TotalPercent = 0
             ElseIf VarianceActual = 0 And VarianceBudget <> 0 Then
                 TotalPercent = -1
