@@ -65,9 +65,9 @@ Partial Public Class BudgetComparisonReport
             urdBudgetTotal = PrimObjIncome.GrandBudgetTotal - PrimObjExpense.GrandBudgetTotal + PrimObjResIncome.GrandBudgetTotal - PrimObjResExpense.GrandBudgetTotal
             urdVarianceTotal = PrimObjIncome.GrandVarianceTotal - PrimObjExpense.GrandVarianceTotal + PrimObjResIncome.GrandVarianceTotal - PrimObjResExpense.GrandVarianceTotal
             'Calculate percentages
-            If Abs(urdNetTotal) = urdBudgetTotal Then
-                ' Reached when the absolute net equals the budget, which includes both being zero,
-                ' so 0% shows then.
+            If urdNetTotal = urdBudgetTotal Then
+                ' Reached when the net equals the budget, which includes both being zero, so 0%
+                ' shows then.
                 urdPercent = 0
             ElseIf urdNetTotal = 0 And urdBudgetTotal <> 0 Then
                 ' No net activity against a nonzero budget shows -100%.
@@ -94,7 +94,7 @@ Partial Public Class BudgetComparisonReport
             urdBudgetTotal = PrimObjIncome.GrandYTDBudgetTotal - PrimObjExpense.GrandYTDBudgetTotal + PrimObjResIncome.GrandYTDBudgetTotal - PrimObjResExpense.GrandYTDBudgetTotal
             urdVarianceTotal = PrimObjIncome.GrandYTDVarianceTotal - PrimObjExpense.GrandYTDVarianceTotal + PrimObjResIncome.GrandYTDVarianceTotal - PrimObjResExpense.GrandYTDVarianceTotal
             'Calculate percentages
-            If Abs(urdNetTotal) = urdBudgetTotal Then
+            If urdNetTotal = urdBudgetTotal Then
                 urdPercent = 0
             ElseIf urdNetTotal = 0 And urdBudgetTotal <> 0 Then
                 urdPercent = -1
@@ -241,7 +241,7 @@ Partial Public Class BudgetComparisonReport
         tempVarianceTotal = PrimObjIncome.GrandVarianceTotal - PrimObjExpense.GrandVarianceTotal + PrimObjResIncome.GrandVarianceTotal - PrimObjResExpense.GrandVarianceTotal
 
         'need special handling for cases where the budget and/or Net are zero
-        If Abs(tempNetTotal) = tempBudgetTotal Then
+        If tempNetTotal = tempBudgetTotal Then
             percent = 0
         ElseIf tempNetTotal = 0 And tempBudgetTotal <> 0 Then
             percent = -1
@@ -308,7 +308,7 @@ Partial Public Class BudgetComparisonReport
         tempBudgetTotal = PrimObjIncome.GrandYTDBudgetTotal - PrimObjExpense.GrandYTDBudgetTotal + PrimObjResIncome.GrandYTDBudgetTotal - PrimObjResExpense.GrandYTDBudgetTotal
         tempVarianceTotal = PrimObjIncome.GrandYTDVarianceTotal - PrimObjExpense.GrandYTDVarianceTotal + PrimObjResIncome.GrandYTDVarianceTotal - PrimObjResExpense.GrandYTDVarianceTotal
         'Calculate percentages
-        If Abs(tempNetTotal) = tempBudgetTotal Then
+        If tempNetTotal = tempBudgetTotal Then
             percent = 0
         ElseIf tempNetTotal = 0 And tempBudgetTotal <> 0 Then
             percent = -1
