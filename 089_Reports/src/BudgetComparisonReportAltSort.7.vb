@@ -47,11 +47,11 @@ Partial Public Class BudgetComparisonReportAltSort
             prevActualAmount = (PrimObjIncome.GrandBudgetTotal - PrimObjExpense.GrandBudgetTotal) + PrimObjResIncome.GrandBudgetTotal - PrimObjResExpense.GrandBudgetTotal
             varAmount = (PrimObjIncome.GrandVarianceTotal - PrimObjExpense.GrandVarianceTotal) + PrimObjResIncome.GrandVarianceTotal - PrimObjResExpense.GrandVarianceTotal
 
-            ' The percent is 0 whenever the absolute actual equals the budget. If the actual
+            ' The percent is 0 whenever the actual equals the budget. If the actual
             ' is 0 and the budget is not, it is -1, shown as -100.00%. If the budget is 0 and
             ' the actual is not, it is 1, shown as 100.00%. This avoids dividing by a zero
             ' budget.
-            If Math.Abs(ActualAmount) = prevActualAmount Then
+            If ActualAmount = prevActualAmount Then
                 var = 0
             ElseIf ActualAmount = 0 And prevActualAmount <> 0 Then
                 var = -1
@@ -78,7 +78,7 @@ Partial Public Class BudgetComparisonReportAltSort
             prevActualAmount = (PrimObjIncome.GrandYTDBudgetTotal - PrimObjExpense.GrandYTDBudgetTotal) + PrimObjResIncome.GrandYTDBudgetTotal - PrimObjResExpense.GrandYTDBudgetTotal
             varAmount = (PrimObjIncome.GrandYTDVarianceTotal - PrimObjExpense.GrandYTDVarianceTotal) + PrimObjResIncome.GrandYTDVarianceTotal - PrimObjResExpense.GrandYTDVarianceTotal
 
-            If Math.Abs(ActualAmount) = prevActualAmount Then
+            If ActualAmount = prevActualAmount Then
                 var = 0
             ElseIf ActualAmount = 0 And prevActualAmount <> 0 Then
                 var = -1
@@ -210,9 +210,9 @@ Partial Public Class BudgetComparisonReportAltSort
             prevActualAmount = (PrimObjIncome.GrandBudgetTotal - PrimObjExpense.GrandBudgetTotal) + PrimObjResIncome.GrandBudgetTotal - PrimObjResExpense.GrandBudgetTotal
             varAmount = (PrimObjIncome.GrandVarianceTotal - PrimObjExpense.GrandVarianceTotal) + PrimObjResIncome.GrandVarianceTotal - PrimObjResExpense.GrandVarianceTotal
 
-            ' Same percent rules as in the user-defined layout: equal absolute actual and
-            ' budget gives 0, a zero actual gives -1, and a zero budget gives 1.
-            If Math.Abs(ActualAmount) = prevActualAmount Then
+            ' Same percent rules as in the user-defined layout: equal actual and budget
+            ' gives 0, a zero actual gives -1, and a zero budget gives 1.
+            If ActualAmount = prevActualAmount Then
                 var = 0
             ElseIf ActualAmount = 0 And prevActualAmount <> 0 Then
                 var = -1
@@ -265,7 +265,7 @@ Partial Public Class BudgetComparisonReportAltSort
             prevActualAmount = (PrimObjIncome.GrandYTDBudgetTotal - PrimObjExpense.GrandYTDBudgetTotal) + PrimObjResIncome.GrandYTDBudgetTotal - PrimObjResExpense.GrandYTDBudgetTotal
             varAmount = (PrimObjIncome.GrandYTDVarianceTotal - PrimObjExpense.GrandYTDVarianceTotal) + PrimObjResIncome.GrandYTDVarianceTotal - PrimObjResExpense.GrandYTDVarianceTotal
 
-            If Math.Abs(ActualAmount) = prevActualAmount Then
+            If ActualAmount = prevActualAmount Then
                 var = 0
             ElseIf ActualAmount = 0 And prevActualAmount <> 0 Then
                 var = -1
