@@ -33,10 +33,9 @@ Partial Public Class BudgetComparisonSummary
             CurrAmount = PrimObjIncome.GrandActualTotal - PrimObjExpense.GrandActualTotal
             CurrBudget = PrimObjIncome.GrandBudgetTotal - PrimObjExpense.GrandBudgetTotal
             CurrVariance = PrimObjIncome.GrandVarianceTotal - PrimObjExpense.GrandVarianceTotal
-            ' Tested first, so when the actual's magnitude equals the budget (including both being
-            ' zero) the percentage is 0 and no division happens. For example, an actual of -500
-            ' against a budget of 500 also shows 0%.
-            If Math.Abs(CurrAmount) = CurrBudget Then
+            ' Tested first, so when the actual equals the budget (including both being zero) the
+            ' percentage is 0 and no division happens.
+            If CurrAmount = CurrBudget Then
                 PercChg = 0
             ElseIf CurrAmount = 0 And CurrBudget <> 0 Then
                 PercChg = -1
@@ -65,7 +64,7 @@ Partial Public Class BudgetComparisonSummary
             ytdBudget = PrimObjIncome.GrandYTDBudgetTotal - PrimObjExpense.GrandYTDBudgetTotal
             ytdVariance = PrimObjIncome.GrandYTDVarianceTotal - PrimObjExpense.GrandYTDVarianceTotal
             ' The year-to-date percentage follows the same four rules as the period percentage.
-            If Math.Abs(ytdAmount) = ytdBudget Then
+            If ytdAmount = ytdBudget Then
                 ytdPercchg = 0
             ElseIf ytdAmount = 0 And ytdBudget <> 0 Then
                 ytdPercchg = -1
@@ -198,7 +197,7 @@ Partial Public Class BudgetComparisonSummary
             CurrAmount = PrimObjIncome.GrandActualTotal - PrimObjExpense.GrandActualTotal
             CurrBudget = PrimObjIncome.GrandBudgetTotal - PrimObjExpense.GrandBudgetTotal
             CurrVariance = PrimObjIncome.GrandVarianceTotal - PrimObjExpense.GrandVarianceTotal
-            If Math.Abs(CurrAmount) = CurrBudget Then
+            If CurrAmount = CurrBudget Then
                 PercChg = 0
             ElseIf CurrAmount = 0 And CurrBudget <> 0 Then
                 PercChg = -1
@@ -263,7 +262,7 @@ Partial Public Class BudgetComparisonSummary
             ytdAmount = PrimObjIncome.GrandYTDActualTotal - PrimObjExpense.GrandYTDActualTotal
             ytdBudget = PrimObjIncome.GrandYTDBudgetTotal - PrimObjExpense.GrandYTDBudgetTotal
             ytdVariance = PrimObjIncome.GrandYTDVarianceTotal - PrimObjExpense.GrandYTDVarianceTotal
-            If Math.Abs(ytdAmount) = ytdBudget Then
+            If ytdAmount = ytdBudget Then
                 ytdPercchg = 0
             ElseIf ytdAmount = 0 And ytdBudget <> 0 Then
                 ytdPercchg = -1
