@@ -38,12 +38,11 @@ Partial Public Class BudgetComparisonSummary
             num1 = PrimObjIncome.GrandActualTotal - PrimObjExpense.GrandActualTotal + PrimObjResIncome.GrandActualTotal - PrimObjResExpense.GrandActualTotal
             num2 = PrimObjIncome.GrandBudgetTotal - PrimObjExpense.GrandBudgetTotal + PrimObjResIncome.GrandBudgetTotal - PrimObjResExpense.GrandBudgetTotal
             num3 = PrimObjIncome.GrandVarianceTotal - PrimObjExpense.GrandVarianceTotal + PrimObjResIncome.GrandVarianceTotal - PrimObjResExpense.GrandVarianceTotal
-            ' The percent rules run in this order. When the absolute actual equals the budget the
-            ' percent is 0, and that includes an actual of -500 against a budget of 500. A zero
-            ' actual against a nonzero budget shows -100%. A nonzero actual against a zero budget
+            ' The percent rules run in this order. When the actual equals the budget the percent
+            ' is 0. A zero actual against a nonzero budget shows -100%. A nonzero actual against a zero budget
             ' shows 100%. Otherwise the percent is variance divided by budget, so the Else branch
             ' never divides by zero.
-            If Math.Abs(num1) = num2 Then
+            If num1 = num2 Then
                 pct = 0
             ElseIf num1 = 0 And num2 <> 0 Then
                 pct = -1
@@ -66,7 +65,7 @@ Partial Public Class BudgetComparisonSummary
             num1 = PrimObjIncome.GrandYTDActualTotal - PrimObjExpense.GrandYTDActualTotal + PrimObjResIncome.GrandYTDActualTotal - PrimObjResExpense.GrandYTDActualTotal
             num2 = PrimObjIncome.GrandYTDBudgetTotal - PrimObjExpense.GrandYTDBudgetTotal + PrimObjResIncome.GrandYTDBudgetTotal - PrimObjResExpense.GrandYTDBudgetTotal
             num3 = PrimObjIncome.GrandYTDVarianceTotal - PrimObjExpense.GrandYTDVarianceTotal + PrimObjResIncome.GrandYTDVarianceTotal - PrimObjResExpense.GrandYTDVarianceTotal
-            If Math.Abs(num1) = num2 Then
+            If num1 = num2 Then
                 pct = 0
             ElseIf num1 = 0 And num2 <> 0 Then
                 pct = -1
@@ -161,7 +160,7 @@ Partial Public Class BudgetComparisonSummary
             num1 = PrimObjIncome.GrandActualTotal - PrimObjExpense.GrandActualTotal + PrimObjResIncome.GrandActualTotal - PrimObjResExpense.GrandActualTotal
             num2 = PrimObjIncome.GrandBudgetTotal - PrimObjExpense.GrandBudgetTotal + PrimObjResIncome.GrandBudgetTotal - PrimObjResExpense.GrandBudgetTotal
             num3 = PrimObjIncome.GrandVarianceTotal - PrimObjExpense.GrandVarianceTotal + PrimObjResIncome.GrandVarianceTotal - PrimObjResExpense.GrandVarianceTotal
-            If Math.Abs(num1) = num2 Then
+            If num1 = num2 Then
                 pct = 0
             ElseIf num1 = 0 And num2 <> 0 Then
                 pct = -1
@@ -202,7 +201,7 @@ Partial Public Class BudgetComparisonSummary
             num1 = PrimObjIncome.GrandYTDActualTotal - PrimObjExpense.GrandYTDActualTotal + PrimObjResIncome.GrandYTDActualTotal - PrimObjResExpense.GrandYTDActualTotal
             num2 = PrimObjIncome.GrandYTDBudgetTotal - PrimObjExpense.GrandYTDBudgetTotal + PrimObjResIncome.GrandYTDBudgetTotal - PrimObjResExpense.GrandYTDBudgetTotal
             num3 = PrimObjIncome.GrandYTDVarianceTotal - PrimObjExpense.GrandYTDVarianceTotal + PrimObjResIncome.GrandYTDVarianceTotal - PrimObjResExpense.GrandYTDVarianceTotal
-            If Math.Abs(num1) = num2 Then
+            If num1 = num2 Then
                 pct = 0
             ElseIf num1 = 0 And num2 <> 0 Then
                 pct = -1
