@@ -133,7 +133,7 @@ Partial Public Class BudgetComparisonSummary
                 If mPostingStart.Month > mFYMonth Then
                     iRet = mPostingStart.Month - mFYMonth
                 ElseIf mPostingStart.Month < mFYMonth Then
-                    iRet = 12 - mFYMonth - 1
+                    iRet = 0
                 ElseIf mPostingStart.Month = mFYMonth Then
                     iRet = 0
                 End If
