@@ -61,7 +61,7 @@ Partial Public Class BudgetComparisonSummary
         End Try
     End Function
 
-    Private Function CreateYTDChildAccount(ByVal dr As DataRow, ByVal totBalance As Decimal, ByVal budgetedBal As Decimal, ByVal YTDBudgetedBal As Integer, ByVal bShowAccountNumber As Boolean) As Common_Objects.ReportAccount
+    Private Function CreateYTDChildAccount(ByVal dr As DataRow, ByVal totBalance As Decimal, ByVal budgetedBal As Decimal, ByVal YTDBudgetedBal As Decimal, ByVal bShowAccountNumber As Boolean) As Common_Objects.ReportAccount
 
         Try
             Dim ra As New Common_Objects.ReportAccount(bShowAccountNumber)
@@ -76,7 +76,7 @@ Partial Public Class BudgetComparisonSummary
 
             Dim rs() As DataRow = mDSBalances.Tables("AnnualBudget").Select("AccountID = " & xNullFunctions.iNull(ra.AccountID, 1))
             For Each r As DataRow In rs
-                ra.AnnualBudget = xNullFunctions.decNull(r("BudgetedAmount"))
+                ra.AnnualBudget += xNullFunctions.decNull(r("BudgetedAmount"))
             Next
 
             Return ra
