@@ -87,13 +87,13 @@ Partial Public Class BudgetComparisonSummary
 
                     ' Children's year-to-date balances are added only inside this loop, so an
                     ' account with no unused ytdBalances row of its own gets none of them.
-                    Dim ytdChildRows() As DataRow = mDSBalances.Tables("ytdBalances").Select("ParentID = " & xNullFunctions.iNull(balanceRow("AccountID"), 0, True))
+                    Dim ytdChildRows() As DataRow = mDSBalances.Tables("ytdBalances").Select("Used IS NULL AND ParentID = " & xNullFunctions.iNull(balanceRow("AccountID"), 0, True))
                     For Each ytdChildRow As DataRow In ytdChildRows
                         ytdAmt += xNullFunctions.decNull(ytdChildRow("Balance"), 0, True)
                         iTranCnt += xNullFunctions.iNull(ytdChildRow("TransactionCount"), 0, True)
                         ytdChildRow("Used") = 1
 
-                        Dim ytdBudgetRows() As DataRow = mDSBalances.Tables("YTDBudgeted").Select("Used IS NULL AND AccountID = " & xNullFunctions.iNull(ytdLowerLevelRow("AccountID"), 0, True))
+                        Dim ytdBudgetRows() As DataRow = mDSBalances.Tables("YTDBudgeted").Select("Used IS NULL AND AccountID = " & xNullFunctions.iNull(ytdChildRow("AccountID"), 0, True))
                         For Each ytdBudgetRow As DataRow In ytdBudgetRows
                             ytdBudget += xNullFunctions.decNull(ytdBudgetRow("BudgetedAmount"), 0, True)
                             ytdBudgetRow("Used") = 1
@@ -191,6 +191,8 @@ Partial Public Class BudgetComparisonSummary
             ' with year activity but no matching row in Balances.
             Dim ytdNAbalanceRows() As DataRow = mDSBalances.Tables("ytdBalances").Select("Used IS NULL", "CategoryName, AccountNumber")
             For Each nabalanceRow As DataRow In ytdNAbalanceRows
+                If Not IsDBNull(nabalanceRow("Used")) Then Continue For
+                nabalanceRow("Used") = 1
 
                 ' Starts from the ytdBalances row's balance and adds its children's. This
                 ' value is passed to CreateYTDChildAccount.
@@ -199,39 +201,38 @@ Partial Public Class BudgetComparisonSummary
                 Dim MTDBudget As Decimal = 0
                 Dim ytdBudget As Decimal = 0
 
-                Dim ytdlowerlevelRows() As DataRow = mDSBalances.Tables("ytdBalances").Select("ParentID = " & xNullFunctions.iNull(nabalanceRow("AccountID"), 0, True))
+                Dim ytdlowerlevelRows() As DataRow = mDSBalances.Tables("ytdBalances").Select("Used IS NULL AND ParentID = " & xNullFunctions.iNull(nabalanceRow("AccountID"), 0, True))
                 For Each ytdlowerlevelRow As DataRow In ytdlowerlevelRows
                     MTDamt += xNullFunctions.decNull(ytdlowerlevelRow("Balance"), 0, True)
                     iTranCnt += xNullFunctions.iNull(ytdlowerlevelRow("TransactionCount"), 0, True)
+                    ytdlowerlevelRow("Used") = 1
 
-                    ' A null CostCenterID on the child is matched as cost center 1. This is an
-                    ' assignment, not a sum, so with several matching rows only the last one's
-                    ' amount is kept.
+                    ' A null CostCenterID on the child is matched as cost center 1. Every
+                    ' matching row's amount is added.
                     Dim MTDBudgetRows() As DataRow = mDSBalances.Tables("Budgeted").Select("Used IS NULL AND AccountID = " & xNullFunctions.iNull(ytdlowerlevelRow("AccountID"), 0, True) & " AND CostCenterID = " & xNullFunctions.iNull(ytdlowerlevelRow("CostCenterID"), 1, True))
                     For Each MTDBudgetRow As DataRow In MTDBudgetRows
-                        MTDBudget = xNullFunctions.decNull(MTDBudgetRow("BudgetedAmount"), 0, True)
+                        MTDBudget += xNullFunctions.decNull(MTDBudgetRow("BudgetedAmount"), 0, True)
                         MTDBudgetRow("Used") = 1
                     Next
 
                     Dim ytdBudgetRows() As DataRow = mDSBalances.Tables("YTDBudgeted").Select("Used IS NULL AND AccountID = " & xNullFunctions.iNull(ytdlowerlevelRow("AccountID"), 0, True) & " AND CostCenterID = " & xNullFunctions.iNull(ytdlowerlevelRow("CostCenterID"), 1, True))
                     For Each ytdBudgetRow As DataRow In ytdBudgetRows
-                        ytdBudget = xNullFunctions.decNull(ytdBudgetRow("BudgetedAmount"), 0, True)
+                        ytdBudget += xNullFunctions.decNull(ytdBudgetRow("BudgetedAmount"), 0, True)
                         ytdBudgetRow("Used") = 1
                     Next
                 Next
 
                 Dim annualbudget As Decimal = 0
-                ' This also assigns rather than adds, so it replaces any month budget already
-                ' taken from a child above.
+                ' This also adds, so the month budget taken from a child above stays in.
                 Dim mthbudgetRows() As DataRow = mDSBalances.Tables("Budgeted").Select("Used IS NULL AND AccountID = " & xNullFunctions.iNull(nabalanceRow("AccountID"), 0, True))
                 For Each mthbudgetRow As DataRow In mthbudgetRows
-                    MTDBudget = xNullFunctions.decNull(mthbudgetRow("BudgetedAmount"), 0, True)
+                    MTDBudget += xNullFunctions.decNull(mthbudgetRow("BudgetedAmount"), 0, True)
                     mthbudgetRow("Used") = 1
                 Next
 
                 Dim ytdbudgetAllRows() As DataRow = mDSBalances.Tables("YTDBudgeted").Select("Used IS NULL AND AccountID = " & xNullFunctions.iNull(nabalanceRow("AccountID"), 0, True))
                 For Each ytdbudgetRow As DataRow In ytdbudgetAllRows
-                    ytdBudget = xNullFunctions.decNull(ytdbudgetRow("BudgetedAmount"), 0, True)
+                    ytdBudget += xNullFunctions.decNull(ytdbudgetRow("BudgetedAmount"), 0, True)
                     ytdbudgetRow("Used") = 1
                 Next
 
@@ -283,40 +284,40 @@ Partial Public Class BudgetComparisonSummary
 
                     ' The lookup goes by the budget row's AccountID in ytdBalances, on the
                     ' same cost center rules as the second pass.
-                    Dim lowerlevelRows() As DataRow = mDSBalances.Tables("ytdBalances").Select("ParentID = " & xNullFunctions.iNull(AnnualBudgetRow("AccountID"), 0, True))
+                    Dim lowerlevelRows() As DataRow = mDSBalances.Tables("ytdBalances").Select("Used IS NULL AND ParentID = " & xNullFunctions.iNull(AnnualBudgetRow("AccountID"), 0, True))
                     For Each lowerlevelRow As DataRow In lowerlevelRows
                         MTDamt += xNullFunctions.decNull(lowerlevelRow("Balance"), 0, True)
                         iTranCnt += xNullFunctions.iNull(lowerlevelRow("TransactionCount"), 0, True)
 
                         Dim MTDBudgetRows() As DataRow = mDSBalances.Tables("Budgeted").Select("Used IS NULL AND AccountID = " & xNullFunctions.iNull(lowerlevelRow("AccountID"), 0, True) & " AND CostCenterID = " & xNullFunctions.iNull(lowerlevelRow("CostCenterID"), 1, True))
                         For Each MTDBudgetRow As DataRow In MTDBudgetRows
-                            MTDBudget = xNullFunctions.decNull(MTDBudgetRow("BudgetedAmount"), 0, True)
+                            MTDBudget += xNullFunctions.decNull(MTDBudgetRow("BudgetedAmount"), 0, True)
                             MTDBudgetRow("Used") = 1
                         Next
 
                         Dim ytdBudgetRows() As DataRow = mDSBalances.Tables("YTDBudgeted").Select("Used IS NULL AND AccountID = " & xNullFunctions.iNull(lowerlevelRow("AccountID"), 0, True) & " AND CostCenterID = " & xNullFunctions.iNull(lowerlevelRow("CostCenterID"), 1, True))
                         For Each ytdBudgetRow As DataRow In ytdBudgetRows
-                            ytdBudget = xNullFunctions.decNull(ytdBudgetRow("BudgetedAmount"), 0, True)
+                            ytdBudget += xNullFunctions.decNull(ytdBudgetRow("BudgetedAmount"), 0, True)
                             ytdBudgetRow("Used") = 1
                         Next
                     Next
 
                     Dim mthbudgetRows() As DataRow = mDSBalances.Tables("Budgeted").Select("Used IS NULL AND AccountID = " & xNullFunctions.iNull(AnnualBudgetRow("AccountID"), 0, True))
                     For Each mthbudgetRow As DataRow In mthbudgetRows
-                        MTDBudget = xNullFunctions.decNull(mthbudgetRow("BudgetedAmount"), 0, True)
+                        MTDBudget += xNullFunctions.decNull(mthbudgetRow("BudgetedAmount"), 0, True)
                         mthbudgetRow("Used") = 1
                     Next
 
                     Dim ytdbudgetAllRows() As DataRow = mDSBalances.Tables("YTDBudgeted").Select("Used IS NULL AND AccountID = " & xNullFunctions.iNull(AnnualBudgetRow("AccountID"), 0, True))
                     For Each ytdbudgetRow As DataRow In ytdbudgetAllRows
-                        ytdBudget = xNullFunctions.decNull(ytdbudgetRow("BudgetedAmount"), 0, True)
+                        ytdBudget += xNullFunctions.decNull(ytdbudgetRow("BudgetedAmount"), 0, True)
                         ytdbudgetRow("Used") = 1
                     Next
 
 
-                    ' The annual amount is not part of this test. With hiding on, an entry
-                    ' whose only figure is its annual budget is dropped.
-                    If MTDamt = 0 And MTDBudget = 0 And ytdBudget = 0 And iTranCnt <> 0 Then
+                    ' The annual amount is part of this test. With hiding on, an entry whose
+                    ' only figure is its annual budget is kept.
+                    If MTDamt = 0 And MTDBudget = 0 And ytdBudget = 0 And xNullFunctions.decNull(AnnualBudgetRow("BudgetedAmount"), 0, True) = 0 And iTranCnt <> 0 Then
                         If bHideZeroBalances Then iTranCnt = 0
                     End If
 
