@@ -213,10 +213,10 @@ Partial Public Class BudgetComparisonSummary
                         If (Math.Abs(catActAmount) = catBudAmount) Then
                             priVarPercent = 0
                         ElseIf ((catActAmount = 0) And (catBudAmount <> 0)) Then
-                            priVarPercent = (-1)
+                            priVarPercent = 1
                         ElseIf (catBudAmount = 0) Then
                             If (catActAmount <> 0) Then
-                                priVarPercent = 1
+                                priVarPercent = (-1)
                             Else
                                 priVarPercent = 0
                             End If
@@ -251,10 +251,10 @@ Partial Public Class BudgetComparisonSummary
                         If (Math.Abs(catYActAmount) = catYBudAmount) Then
                             priYVarPercent = 0
                         ElseIf ((catYActAmount = 0) And (catYBudAmount <> 0)) Then
-                            priYVarPercent = (-1)
+                            priYVarPercent = 1
                         ElseIf (catYBudAmount = 0) Then
                             If (catYActAmount <> 0) Then
-                                priYVarPercent = 1
+                                priYVarPercent = (-1)
                             Else
                                 priYVarPercent = 0
                             End If
@@ -424,10 +424,10 @@ Partial Public Class BudgetComparisonSummary
                 If (Math.Abs(priActAmount) = priBudAmount) Then
                     priVarPercent = 0
                 ElseIf ((priActAmount = 0) And (priBudAmount <> 0)) Then
-                    priVarPercent = (-1)
+                    priVarPercent = 1
                 ElseIf (priBudAmount = 0) Then
                     If (priActAmount <> 0) Then
-                        priVarPercent = 1
+                        priVarPercent = (-1)
                     Else
                         priVarPercent = 0
                     End If
@@ -456,10 +456,10 @@ Partial Public Class BudgetComparisonSummary
                 If (Math.Abs(priYActAmount) = priYBudAmount) Then
                     priYVarPercent = 0
                 ElseIf ((priYActAmount = 0) And (priYBudAmount <> 0)) Then
-                    priYVarPercent = (-1)
+                    priYVarPercent = 1
                 ElseIf (priYBudAmount = 0) Then
                     If (priYActAmount <> 0) Then
-                        priYVarPercent = 1
+                        priYVarPercent = (-1)
                     Else
                         priYVarPercent = 0
                     End If
@@ -739,10 +739,10 @@ Partial Public Class BudgetComparisonSummary
                         If (Math.Abs(catActAmount) = catBudAmount) Then
                             priVarPercent = 0
                         ElseIf ((catActAmount = 0) And (catBudAmount <> 0)) Then
-                            priVarPercent = (-1)
+                            priVarPercent = 1
                         ElseIf (catBudAmount = 0) Then
                             If (catActAmount <> 0) Then
-                                priVarPercent = 1
+                                priVarPercent = (-1)
                             Else
                                 priVarPercent = 0
                             End If
@@ -816,10 +816,10 @@ Partial Public Class BudgetComparisonSummary
                         If (Math.Abs(catYActAmount) = catYBudAmount) Then
                             priYVarPercent = 0
                         ElseIf ((catYActAmount = 0) And (catYBudAmount <> 0)) Then
-                            priYVarPercent = (-1)
+                            priYVarPercent = 1
                         ElseIf (catYBudAmount = 0) Then
                             If (catYActAmount <> 0) Then
-                                priYVarPercent = 1
+                                priYVarPercent = (-1)
                             Else
                                 priYVarPercent = 0
                             End If
@@ -902,10 +902,10 @@ Partial Public Class BudgetComparisonSummary
                     If (Math.Abs(priActAmount) = priBudAmount) Then
                         priVarPercent = 0
                     ElseIf ((priActAmount = 0) And (priBudAmount <> 0)) Then
-                        priVarPercent = (-1)
+                        priVarPercent = 1
                     ElseIf (priBudAmount = 0) Then
                         If (priActAmount <> 0) Then
-                            priVarPercent = 1
+                            priVarPercent = (-1)
                         Else
                             priVarPercent = 0
                         End If
@@ -934,10 +934,10 @@ Partial Public Class BudgetComparisonSummary
                     If (Math.Abs(priYActAmount) = priYBudAmount) Then
                         priYVarPercent = 0
                     ElseIf ((priYActAmount = 0) And (priYBudAmount <> 0)) Then
-                        priYVarPercent = (-1)
+                        priYVarPercent = 1
                     ElseIf (priYBudAmount = 0) Then
                         If (priYActAmount <> 0) Then
-                            priYVarPercent = 1
+                            priYVarPercent = (-1)
                         Else
                             priYVarPercent = 0
                         End If
