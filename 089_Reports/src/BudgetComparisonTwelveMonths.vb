@@ -365,7 +365,7 @@ AddBudget:
                             decYTD += xNullFunctions.decNull(rs("Balance"), 0, True)
                             iTranCount += xNullFunctions.iNull(rs("TransactionCount"), 0,)
                             rs("Used") = 1
-                            For Each rf As DataRow In mDSBalances.Tables("ytdBalances").Select("ParentID = " & xNullFunctions.iNull(blRow("AccountID"), 0,))
+                            For Each rf As DataRow In mDSBalances.Tables("ytdBalances").Select("Used IS NULL AND ParentID = " & xNullFunctions.iNull(blRow("AccountID"), 0,))
                                 decYTD += xNullFunctions.decNull(rf("Balance"), 0, True)
                                 iTranCount += xNullFunctions.iNull(rf("TransactionCount"), 0,)
                                 rf("Used") = 1
@@ -494,11 +494,14 @@ AddBudget:
             ' Final pass: ytd rows not used above belong to accounts with year-to-date activity
             ' but no listed month row. They are added as accounts with only a year-to-date total.
             For Each blRow As DataRow In mDSBalances.Tables("ytdBalances").Select("Used IS NULL", "CategoryName, AccountNumber")
+                If Not IsDBNull(blRow("Used")) Then Continue For
+                blRow("Used") = 1
                 Dim decYTD As Decimal = xNullFunctions.decNull(blRow("Balance"), 0, True)
                 Dim iTranCount As Int32 = xNullFunctions.iNull(blRow("TransactionCount"), 0,)
-                For Each rf As DataRow In mDSBalances.Tables("ytdBalances").Select("ParentID = " & xNullFunctions.iNull(blRow("AccountID"), 0,))
+                For Each rf As DataRow In mDSBalances.Tables("ytdBalances").Select("Used IS NULL AND ParentID = " & xNullFunctions.iNull(blRow("AccountID"), 0,))
                     decYTD += xNullFunctions.decNull(rf("Balance"), 0, True)
                     iTranCount += xNullFunctions.iNull(rf("TransactionCount"), 0,)
+                    rf("Used") = 1
                 Next
                 ' Rows without transactions, counting their children, are dropped even when the
                 ' balance is nonzero.
