@@ -251,7 +251,7 @@ Public Class PELRAVELBudgetComparison
                                ' ytd rows that never matched a top-level account in any month's
                                ' Balances table.
                                ytdBalRowChild("Used") = 1
-                               Dim ytdGrandChildRows As DataRow() = mDSBalances.Tables("ytdBalances").Select("ParentID = " & xNullFunctions.iNull(balRow("AccountID")))
+                               Dim ytdGrandChildRows As DataRow() = mDSBalances.Tables("ytdBalances").Select("Used IS NULL AND ParentID = " & xNullFunctions.iNull(balRow("AccountID")))
                                For Each ytdGrandBalRowChild In ytdGrandChildRows
                                    AdjustedBalance += xNullFunctions.decNull(ytdGrandBalRowChild("Balance"))
                                    ytdTotalCount += xNullFunctions.iNull(ytdGrandBalRowChild("TransactionCount"))
@@ -385,11 +385,14 @@ Public Class PELRAVELBudgetComparison
                '	be shown in the YTD area for the Budget v Actual^2 report as we do not have the start and YTD 
                '	balances on them.
                For Each balRow As DataRow In mDSBalances.Tables("ytdBalances").Select("Used IS NULL", "CategoryName, AccountNumber")
+                   If Not IsDBNull(balRow("Used")) Then Continue For
+                   balRow("Used") = 1
                    Dim netBalanceTotal As Decimal = xNullFunctions.decNull(balRow("Balance"))
                    Dim netCountTotal As Integer = xNullFunctions.iNull(balRow("TransactionCount"))
-                   For Each balRowChild As DataRow In mDSBalances.Tables("ytdBalances").Select("ParentID = " & xNullFunctions.iNull(balRow("AccountID")))
+                   For Each balRowChild As DataRow In mDSBalances.Tables("ytdBalances").Select("Used IS NULL AND ParentID = " & xNullFunctions.iNull(balRow("AccountID")))
                        netBalanceTotal += xNullFunctions.decNull(balRowChild("Balance"))
                        netCountTotal += xNullFunctions.iNull(balRowChild("TransactionCount"))
+                       balRowChild("Used") = 1
                    Next
                    ' Leftover ytd accounts need at least one transaction, but their balance may
                    ' be zero.
