@@ -285,7 +285,7 @@ Public Class BellanexBudgetComparison
                             ' below.
                             transCount += xNullFunctions.iNull(yd("TransactionCount"))
                             yd("Used") = 1
-                            nxdr = mDSBalances.Tables("ytdBalances").Select("ParentID = " & xNullFunctions.iNull(dr("AccountID")))
+                            nxdr = mDSBalances.Tables("ytdBalances").Select("Used IS NULL AND ParentID = " & xNullFunctions.iNull(dr("AccountID")))
                             For Each ynxdr In nxdr
                                 ytdBalanceTotal += xNullFunctions.decNull(ynxdr("Balance"))
                                 transCount += xNullFunctions.iNull(ynxdr("TransactionCount"))
