@@ -250,7 +250,7 @@ Public Class PELRAVELBudgetComparisonByCC
                                     ' so the closing loop over ytdBalances picks up only accounts
                                     ' that never appeared in any month.
                                     drY("Used") = 1
-                                    Dim GrandDrs() As DataRow = mDSBalances.Tables("ytdBalances").Select("ParentID = " & iNull(dr("AccountID"), , True) & " AND CostCenterID = " & iNull(ccItem.CostCenterID, 1, True))
+                                    Dim GrandDrs() As DataRow = mDSBalances.Tables("ytdBalances").Select("Used IS NULL AND ParentID = " & iNull(dr("AccountID"), , True) & " AND CostCenterID = " & iNull(ccItem.CostCenterID, 1, True))
                                     For Each GrandDr As DataRow In GrandDrs
                                         ytdAmount += decNull(GrandDr("Balance"))
                                         totcount += iNull(GrandDr("TransactionCount"), , True)
