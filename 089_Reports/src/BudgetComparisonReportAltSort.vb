@@ -119,8 +119,8 @@ Partial Public Class BudgetComparisonReportAltSort
             mFYStartDate = dFYStartMonth
 
             sSQL = "EXEC [LoadReportingAccountBalancesByRange] " & xNullFunctions.iNull(ClientID) & "," _
-                                                                       & xNullFunctions.dNull(dFYStartMonth) & "," _
-                                                                       & xNullFunctions.dNull(mPostingEnd)
+                                                                       & xNullFunctions.dNull(dFYStartMonth, 1) & "," _
+                                                                       & xNullFunctions.dNull(mPostingEnd, 1)
 
             ' ytdBalances spans the fiscal year start to the posting end. Balances, below, spans
             ' only the chosen range. Both are tables in the same mDSBalances.
@@ -128,8 +128,8 @@ Partial Public Class BudgetComparisonReportAltSort
 
 
             sSQL = "EXEC [LoadReportingAccountBalancesByRange] " & xNullFunctions.iNull(ClientID) & "," _
-                                                                       & xNullFunctions.dNull(mPostingStart) & "," _
-                                                                       & xNullFunctions.dNull(mPostingEnd)
+                                                                       & xNullFunctions.dNull(mPostingStart, 1) & "," _
+                                                                       & xNullFunctions.dNull(mPostingEnd, 1)
             If Not DT.SelectFill(sSQL, "Balances", mDSBalances, erMsg) Then Return False
 
             'load the budget data
