@@ -134,7 +134,7 @@ Partial Public Class BudgetComparisonReport
 						' An account whose category GetCategory cannot resolve is left off the
 						' report.
 						If Not objCat Is Nothing Then
-							objCat.ChildAccounts.Add(CreateChildAccount(objRow, PeriodBalance, YTDBalance, YTDBudget, PeriodBudget, bShowAccountNumber))
+							objCat.ChildAccounts.Add(CreateChildAccount(objRow, PeriodBalance, YTDBalance, PeriodBudget, YTDBudget, bShowAccountNumber))
 						End If
 					End If
 				End If
@@ -284,7 +284,7 @@ Partial Public Class BudgetComparisonReport
 							If Not objCat Is Nothing Then
 								' 0 is passed for the year-to-date balance because this pass
 								' collects none.
-								objCat.ChildAccounts.Add(CreateChildAccount(objRow, PeriodBalance, 0, YTDBudget, PeriodBudget, bShowAccountNumber))
+								objCat.ChildAccounts.Add(CreateChildAccount(objRow, PeriodBalance, 0, PeriodBudget, YTDBudget, bShowAccountNumber))
 							End If
 						End If
 					End If
