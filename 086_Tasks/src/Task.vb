@@ -270,12 +270,13 @@ Public Class Task
     ''' <summary>
     ''' Height in 15-minute slots. A 9:00 to 10:40 task is 100 minutes, 100 / 15 = 6.67, which the
     ''' Integer return rounds to 7. Abs gives the same height if the end is before the start. A task
-    ''' with only a start takes one slot.
+    ''' with only a start takes one slot. Only the times of day count, as in the block the viewer
+    ''' draws: the end may carry only a time (on 1 January 2000) or a later day.
     ''' </summary>
     Public ReadOnly Property HowTall As Integer
         Get
             If mEndDate > dNull(Nothing) Then
-                Return Math.Abs(DateDiff(DateInterval.Minute, mEndDate, mStartDate) / 15)
+                Return Math.Abs((mEndDate.TimeOfDay - mStartDate.TimeOfDay).TotalMinutes / 15)
             ElseIf mStartDate > dNull(Nothing) Then
                 Return 1
             Else
