@@ -627,6 +627,10 @@ namespace DevExpress.XtraEditors
         protected override void OnEditValueChanged()
         {
             base.OnEditValueChanged();
+            // Editors of one radio group (the same RadioGroupIndex in one container): checking one clears the others.
+            if (Checked && Properties.RadioGroupIndex >= 0 && Parent != null)
+                foreach (Control c in new System.Collections.ArrayList(Parent.Controls))
+                    if (c != this && c is CheckEdit other && other.Properties.RadioGroupIndex == Properties.RadioGroupIndex && other.Checked) other.Checked = false;
             CheckedChanged?.Invoke(this, EventArgs.Empty); Properties.RaiseCheckedChanged(this);
             CheckStateChanged?.Invoke(this, EventArgs.Empty); Properties.RaiseCheckStateChanged(this);
         }
