@@ -76,7 +76,7 @@ Public Class frmTaskTypeList
     ''' </summary>
     Private Function AddTaskType(ByRef erMsg As String) As Boolean
         Try
-            Dim oForm As New frmEditTaskType(mBrandName)
+            Using oForm As New frmEditTaskType(mBrandName)
             If oForm.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 If Not oForm.TaskType Is Nothing Then
                     If oForm.TaskType.Save(erMsg) = False Then Return False
@@ -84,6 +84,7 @@ Public Class frmTaskTypeList
                     If LoadTaskTypes(erMsg) = False Then Return False
                 End If
             End If
+            End Using
 
         Catch ex As Exception
             erMsg = ex.Message
@@ -96,7 +97,7 @@ Public Class frmTaskTypeList
     Private Function EditTaskType(ByRef erMsg As String) As Boolean
         Try
             If Not Me.lbTaskTypes.SelectedItem Is Nothing Then
-                Dim oForm As New frmEditTaskType(CType(Me.lbTaskTypes.SelectedItem, TaskType), mBrandName)
+                Using oForm As New frmEditTaskType(CType(Me.lbTaskTypes.SelectedItem, TaskType), mBrandName)
                 If oForm.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     If Not oForm.TaskType Is Nothing Then
                         If oForm.TaskType.Save(erMsg) = False Then Return False
@@ -104,6 +105,7 @@ Public Class frmTaskTypeList
                         If LoadTaskTypes(erMsg) = False Then Return False
                     End If
                 End If
+                End Using
             End If
 
         Catch ex As Exception
@@ -297,7 +299,7 @@ Public Class frmTaskTypeList
     Private Sub tsbCustomize_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbCustomize.Click
         If Not Me.lbTaskTypes.SelectedItem Is Nothing Then
             Dim iCode As TaskType = CType(Me.lbTaskTypes.SelectedItem, TaskType)
-            Dim dForm As New frmColorPicker(Globals.gUsr.RefID, iCode, mBrandName)
+            Using dForm As New frmColorPicker(Globals.gUsr.RefID, iCode, mBrandName)
             ' The list is reloaded only on OK, reselecting the same type so its new colour is
             ' shown.
             If dForm.ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -307,6 +309,7 @@ Public Class frmTaskTypeList
                     Exit Sub
                 End If
             End If
+            End Using
         End If
     End Sub
 
