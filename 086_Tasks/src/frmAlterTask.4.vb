@@ -305,6 +305,7 @@ Partial Public Class frmAlterTask
                         ' Ask Series or no series
                         Dim seriesForm As New frmChangeSeries
                         Dim responseSeries As DialogResult = seriesForm.ShowDialog()
+                        seriesForm.Dispose()
                         ' Yes edits the series, No edits only this occurrence, and any other
                         ' result cancels the save.
                         If responseSeries = DialogResult.Yes Then
