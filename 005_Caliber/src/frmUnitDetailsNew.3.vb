@@ -69,7 +69,9 @@ Partial Public Class frmUnitDetailsNew
                         ' so later loads use the cache.
                         If PicRecVersionIsCurrent(p.Filename, p.Version) Then
                             'image version is current
-                            .Image = New Bitmap(.Path)
+                            Using bmpFile As New Bitmap(.Path)
+                                .Image = New Bitmap(bmpFile)
+                            End Using
 
                         Else
                             'download outdated image
@@ -131,7 +133,9 @@ Partial Public Class frmUnitDetailsNew
                         .PictureID = p.PicRecID
                         If PicRecVersionIsCurrent(p.Filename, p.Version) Then
                             'image version is current
-                            .Image = New Bitmap(.Path)
+                            Using bmpFile As New Bitmap(.Path)
+                                .Image = New Bitmap(bmpFile)
+                            End Using
 
                         Else
                             'download outdated image
@@ -172,7 +176,9 @@ Partial Public Class frmUnitDetailsNew
                     P.Author = SharedObjects.Globals.gUsr.DisplayFL
                     P.Path = F
                     P.ImageGallery = igMain
-                    P.Image = New Bitmap(P.Path)
+                    Using bmpFile As New Bitmap(P.Path)
+                        P.Image = New Bitmap(bmpFile)
+                    End Using
                     igMain.AddPicture(P)
                     igMain.DisplayPictures()
 
