@@ -95,8 +95,6 @@ Public Class frmDateFilter
 
     ''' <summary>
     ''' Each range runs from midnight of its first day to 11:59:59 PM of its last day, inclusive.
-    ''' Text such as "1/1/" &amp; year is converted implicitly, which relies on the current culture
-    ''' reading dates month first.
     ''' </summary>
     Private Sub ComputeDates()
         Select Case DateOption
@@ -122,35 +120,35 @@ Public Class frmDateFilter
                 dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Day, 7, dt_Start)) & " 11:59:59 PM"
 
             Case Common_Objects.ViewerSettings.DateOptions.ThisMonth
-                dt_Start = CDate(Now.Month & "/1/" & Now.Year).ToShortDateString
+                dt_Start = New Date(Now.Year, Now.Month, 1).ToShortDateString
                 ' Adding one month and subtracting one day gives the last day of the month. For
                 ' February 2024 that is 3/1 minus one day, so 2/29.
                 dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Month, 1, dt_Start)) & " 11:59:59 PM"
 
             Case Common_Objects.ViewerSettings.DateOptions.LastMonth
                 ' Run in March, this starts on 2/1 and ends on the last day of February.
-                dt_Start = DateAdd(DateInterval.Month, -1, CDate(Now.Month & "/1/" & Now.Year)).ToShortDateString
+                dt_Start = DateAdd(DateInterval.Month, -1, New Date(Now.Year, Now.Month, 1)).ToShortDateString
                 dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Month, 1, dt_Start)) & " 11:59:59 PM"
 
             Case Common_Objects.ViewerSettings.DateOptions.ThisQuarter
                 ' Choose maps months 1 to 12 onto the first month of their quarter. Month 8 gives
                 ' 7/1, and the end is 10/1 minus one day, so 9/30.
-                dt_Start = Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10) & "/1/" & Now.Year
+                dt_Start = New Date(Now.Year, CInt(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10)), 1)
                 dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Quarter, 1, dt_Start)) & " 11:59:59 PM"
 
             Case Common_Objects.ViewerSettings.DateOptions.LastQuarter
                 ' Run in February, the quarter start is 1/1. Stepping back one quarter gives 10/1
                 ' of the previous year, ending 12/31.
-                dt_Start = DateAdd(DateInterval.Quarter, -1, CDate(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10) & "/1/" & Now.Year)).ToShortDateString
+                dt_Start = DateAdd(DateInterval.Quarter, -1, New Date(Now.Year, CInt(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10)), 1)).ToShortDateString
                 dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Quarter, 1, dt_Start)) & " 11:59:59 PM"
 
             Case Common_Objects.ViewerSettings.DateOptions.thisYear
-                dt_Start = "1/1/" & Now.Year
-                dt_End = CDate("12/31/" & Now.Year & " 11:59:59 PM")
+                dt_Start = New Date(Now.Year, 1, 1)
+                dt_End = New Date(Now.Year, 12, 31, 23, 59, 59)
 
             Case Common_Objects.ViewerSettings.DateOptions.LastYear
-                dt_Start = "1/1/" & Now.Year - 1
-                dt_End = CDate("12/31/" & Now.Year - 1 & " 11:59:59 PM")
+                dt_Start = New Date(Now.Year - 1, 1, 1)
+                dt_End = New Date(Now.Year - 1, 12, 31, 23, 59, 59)
 
             Case Common_Objects.ViewerSettings.DateOptions.Since
                 dt_Start = dpSince.Value.ToShortDateString
