@@ -306,34 +306,34 @@ Public Class frmArchitecturalReportOptions
 
 
             Case DateOptions.ThisMonth
-                dt_Start = CType(Now.Month & "/" + "1/" & Now.Year, Date).ToShortDateString
+                dt_Start = New Date(Now.Year, Now.Month, 1).ToShortDateString
                 dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Month, 1, dt_Start)) & " 11:59:59 PM"
 
             Case DateOptions.LastMonth
                 ' In January this yields December 1 of the previous year.
-                dt_Start = DateAdd(DateInterval.Month, -1, CType(Now.Month & "/" + "1/" & Now.Year, Date)).ToShortDateString
+                dt_Start = DateAdd(DateInterval.Month, -1, New Date(Now.Year, Now.Month, 1)).ToShortDateString
                 dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Month, 1, dt_Start)) & " 11:59:59 PM"
 
             Case DateOptions.ThisQuarter
                 ' Choose maps the month to the first month of its quarter. For example, August (8)
                 ' gives 7, so the start is July 1 and the end is one quarter later minus a day,
                 ' September 30.
-                dt_Start = CType(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10) & "/" + "1/" & Now.Year, Date).ToShortDateString
+                dt_Start = New Date(Now.Year, CInt(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10)), 1).ToShortDateString
                 dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Quarter, 1, dt_Start)) & " 11:59:59 PM"
 
             Case DateOptions.LastQuarter
                 ' DateAdd handles the year change. In February the quarter start is January 1, and
                 ' one quarter earlier is October 1 of the previous year.
-                dt_Start = DateAdd(DateInterval.Quarter, -1, CType(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10) & "/" + "1/" & Now.Year, Date)).ToShortDateString
+                dt_Start = DateAdd(DateInterval.Quarter, -1, New Date(Now.Year, CInt(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10)), 1)).ToShortDateString
                 dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Quarter, 1, dt_Start)) & " 11:59:59 PM"
 
             Case DateOptions.ThisYear
-                dt_Start = CType("1/1/" & Now.Year, Date).ToShortDateString
-                dt_End = CType("12/31/" & Now.Year, Date) & " 11:59:59 PM"
+                dt_Start = New Date(Now.Year, 1, 1).ToShortDateString
+                dt_End = New Date(Now.Year, 12, 31, 23, 59, 59)
 
             Case DateOptions.LastYear
-                dt_Start = CType("1/1/" & Now.Year - 1, Date).ToShortDateString
-                dt_End = CType("12/31/" & Now.Year - 1, Date) & " 11:59:59 PM"
+                dt_Start = New Date(Now.Year - 1, 1, 1).ToShortDateString
+                dt_End = New Date(Now.Year - 1, 12, 31, 23, 59, 59)
 
             Case DateOptions.Since
                 dt_Start = Me.dpSince.Value.ToShortDateString
