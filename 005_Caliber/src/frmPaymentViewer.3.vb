@@ -184,9 +184,7 @@ Partial Public Class frmPaymentViewer
                                 dt_End = CDate(DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Day, 7, dt_Start)) & " 11:59:59 PM")
                             Case "rdThisMonth"
                                 dt_All = False
-                                ' The month/day/year string is parsed by CDate under the current
-                                ' culture.
-                                dt_Start = CDate(Now.Month & "/1/" & Now.Year).ToShortDateString
+                                dt_Start = New Date(Now.Year, Now.Month, 1).ToShortDateString
                                 dt_End = CDate(DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Month, 1, dt_Start)) &
                                                   " 11:59:59 PM")
                             Case "rdLastMonth"
@@ -194,7 +192,7 @@ Partial Public Class frmPaymentViewer
                                 ' This is the first of the current month minus one month. For
                                 ' example, in March the range runs from February 1 to February's
                                 ' last day.
-                                dt_Start = DateAdd(DateInterval.Month, -1, CDate(Now.Month & "/1/" & Now.Year)).
+                                dt_Start = DateAdd(DateInterval.Month, -1, New Date(Now.Year, Now.Month, 1)).
                                     ToShortDateString
                                 dt_End = CDate(DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Month, 1, dt_Start)) &
                                                   " 11:59:59 PM")
@@ -202,7 +200,7 @@ Partial Public Class frmPaymentViewer
                                 dt_All = False
                                 ' Choose maps months 1-12 to the first month of their quarter. For
                                 ' example, May gives April 1, and dt_End is June 30.
-                                dt_Start = CDate(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10) & "/1/" & Now.Year).
+                                dt_Start = New Date(Now.Year, CInt(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10)), 1).
                                     ToShortDateString
                                 dt_End = CDate(DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Quarter, 1, dt_Start)) &
                                                   " 11:59:59 PM")
@@ -212,20 +210,20 @@ Partial Public Class frmPaymentViewer
                                 ' 1 to March 31.
                                 dt_Start = DateAdd(
                                     DateInterval.Quarter, -1,
-                                    CDate(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10) & "/1/" & Now.Year)).
+                                    New Date(Now.Year, CInt(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10)), 1)).
                                         ToShortDateString
                                 dt_End = CDate(DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Quarter, 1, dt_Start)) &
                                                   " 11:59:59 PM")
                             Case "rdThisYear"
                                 dt_All = False
-                                dt_Start = CDate("1/1/" & Now.Year).ToShortDateString
-                                dt_End = CDate(CDate("12/31/" & Now.Year) & " 11:59:59 PM")
+                                dt_Start = New Date(Now.Year, 1, 1).ToShortDateString
+                                dt_End = New Date(Now.Year, 12, 31, 23, 59, 59)
                             Case "rdLastYear"
                                 dt_All = False
                                 ' Subtraction binds tighter than &, so the prior year number is
                                 ' concatenated.
-                                dt_Start = CDate("1/1/" & Now.Year - 1).ToShortDateString
-                                dt_End = CDate(CDate("12/31/" & Now.Year - 1) & " 11:59:59 PM")
+                                dt_Start = New Date(Now.Year - 1, 1, 1).ToShortDateString
+                                dt_End = New Date(Now.Year - 1, 12, 31, 23, 59, 59)
                             Case "rdSince"
                                 dt_All = False
                                 dt_Start = dpSince.Value.ToShortDateString
