@@ -402,8 +402,7 @@ Public Class frmCDPaymentViewer
     ''' A radio group raises CheckedChanged twice per change: once for the button being cleared and
     ''' once for the one being set. Only the set button computes a range and reloads. rdSince and
     ''' rdBetween are not in this Handles list, so their range is only applied here when a picker
-    ''' raises its event. Dates are built as month/day/year strings and converted to Date
-    ''' implicitly, so they parse as intended only where the current culture reads the month first.
+    ''' raises its event.
     ''' </summary>
     Private Sub radioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdAll.CheckedChanged, rdThisWeek.CheckedChanged, rdThisYear.CheckedChanged, rdThisQuarter.CheckedChanged, rdThisMonth.CheckedChanged, rdToday.CheckedChanged, rdLastYear.CheckedChanged, rdLastWeek.CheckedChanged, rdLastQuarter.CheckedChanged, rdLastMonth.CheckedChanged, rdYesterday.CheckedChanged, dpBetween1.ValueChanged, dpBetween2.ValueChanged, dpSince.CloseUp
         Dim LoadData As Boolean = True
@@ -441,7 +440,7 @@ Public Class frmCDPaymentViewer
                         dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Day, 7, dt_Start)) & " 11:59:59 PM"
                     Case "rdThisMonth"
                         dt_All = False
-                        dt_Start = CDate(Now.Month & "/1/" & Now.Year).ToShortDateString
+                        dt_Start = New Date(Now.Year, Now.Month, 1).ToShortDateString
                         ' First of next month minus one day gives the month's last day, e.g. 2/1
                         ' plus a month less a day is 2/28 or 2/29.
                         dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Month, 1, dt_Start)) & " 11:59:59 PM"
@@ -449,28 +448,28 @@ Public Class frmCDPaymentViewer
                         dt_All = False
                         ' The string is converted to a Date before a month is subtracted, so in
                         ' January this gives 12/1 of the previous year.
-                        dt_Start = (DateAdd(DateInterval.Month, -1, CDate(Now.Month & "/1/" & Now.Year))).ToShortDateString
+                        dt_Start = (DateAdd(DateInterval.Month, -1, New Date(Now.Year, Now.Month, 1))).ToShortDateString
                         dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Month, 1, dt_Start)) & " 11:59:59 PM"
                     Case "rdThisQuarter"
                         dt_All = False
                         ' Choose maps months 1 to 12 to the first month of their quarter. August
                         ' (8) gives 7, so the range is 7/1 to 9/30.
-                        dt_Start = CDate(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10) & "/1/" & Now.Year).ToShortDateString
+                        dt_Start = New Date(Now.Year, CInt(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10)), 1).ToShortDateString
                         dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Quarter, 1, dt_Start)) & " 11:59:59 PM"
                     Case "rdLastQuarter"
                         dt_All = False
                         ' One quarter before this quarter's first day. In February this is 10/1 of
                         ' the previous year, ending 12/31.
-                        dt_Start = (DateAdd(DateInterval.Quarter, -1, Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10) & "/1/" & Now.Year)).ToShortDateString
+                        dt_Start = (DateAdd(DateInterval.Quarter, -1, New Date(Now.Year, CInt(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10)), 1))).ToShortDateString
                         dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Quarter, 1, dt_Start)) & " 11:59:59 PM"
                     Case "rdThisYear"
                         dt_All = False
-                        dt_Start = CDate("1/1/" & Now.Year).ToShortDateString
-                        dt_End = CDate("12/31/" & Now.Year) & " 11:59:59 PM"
+                        dt_Start = New Date(Now.Year, 1, 1).ToShortDateString
+                        dt_End = New Date(Now.Year, 12, 31, 23, 59, 59)
                     Case "rdLastYear"
                         dt_All = False
-                        dt_Start = CDate("1/1/" & (Now.Year - 1)).ToShortDateString
-                        dt_End = CDate("12/31/" & (Now.Year - 1)) & " 11:59:59 PM"
+                        dt_Start = New Date(Now.Year - 1, 1, 1).ToShortDateString
+                        dt_End = New Date(Now.Year - 1, 12, 31, 23, 59, 59)
                     Case "rdSince"
                         dt_All = False
                         dt_Start = dpSince.Value.ToShortDateString
