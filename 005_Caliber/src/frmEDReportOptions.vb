@@ -124,15 +124,15 @@ Public Class frmEDReportOptions
             StartDate = DateAdd(DateInterval.Day, 0 - Today.DayOfWeek, Today).ToShortDateString
             EndDate = CDate(Today.ToShortDateString & " 11:59:59 PM")
         ElseIf rThisMonth.Checked Then
-            StartDate = CDate(Today.Month.ToString & "/1/" & Today.Year.ToString).ToShortDateString
+            StartDate = New Date(Today.Year, Today.Month, 1).ToShortDateString
             EndDate = CDate(Today.ToShortDateString & " 11:59:59 PM")
         ElseIf rThisQuarter.Checked Then
             ' Maps the month to the first month of its quarter. For example, May (5) gives 4, so
             ' the start is April 1.
-            StartDate = CDate(Choose(Today.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10).ToString & "/1/" & Today.Year.ToString).ToShortDateString
+            StartDate = New Date(Today.Year, CInt(Choose(Today.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10)), 1).ToShortDateString
             EndDate = CDate(Today.ToShortDateString & " 11:59:59 PM")
         ElseIf rThisYear.Checked Then
-            StartDate = CDate("1/1/" & Today.Year.ToString).ToShortDateString
+            StartDate = New Date(Today.Year, 1, 1).ToShortDateString
             EndDate = CDate(Today.ToShortDateString & " 11:59:59 PM")
         ElseIf rYesterday.Checked Then
             StartDate = CDate(DateAdd(DateInterval.Day, -1, Today).ToShortDateString)
@@ -143,15 +143,15 @@ Public Class frmEDReportOptions
             StartDate = DateAdd(DateInterval.Day, 0 - (7 + Today.DayOfWeek), Today).ToShortDateString
             EndDate = CDate(DateAdd(DateInterval.Day, 6, StartDate).ToShortDateString & " 11:59:59 PM")
         ElseIf rLastMonth.Checked Then
-            StartDate = DateAdd(DateInterval.Month, -1, CDate(Today.Month.ToString & "/1/" & Today.Year.ToString)).ToShortDateString
+            StartDate = DateAdd(DateInterval.Month, -1, New Date(Today.Year, Today.Month, 1)).ToShortDateString
             ' One second before the next month starts, which is the last moment of last month.
             EndDate = DateAdd(DateInterval.Second, -1, DateAdd(DateInterval.Month, 1, StartDate))
         ElseIf rLastQuarter.Checked Then
-            StartDate = DateAdd(DateInterval.Quarter, -1, CDate(Choose(Today.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10).ToString & "/1/" & Today.Year.ToString)).ToShortDateString
+            StartDate = DateAdd(DateInterval.Quarter, -1, New Date(Today.Year, CInt(Choose(Today.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10)), 1)).ToShortDateString
             EndDate = DateAdd(DateInterval.Second, -1, DateAdd(DateInterval.Quarter, 1, StartDate))
         ElseIf rLastYear.Checked Then
-            StartDate = CDate("1/1/" & Today.Year - 1).ToShortDateString
-            EndDate = CDate("12/31/" & (Today.Year - 1).ToString & " 11:59:59 PM")
+            StartDate = New Date(Today.Year - 1, 1, 1).ToShortDateString
+            EndDate = New Date(Today.Year - 1, 12, 31, 23, 59, 59)
         ElseIf rSince.Checked Then
             StartDate = CDate(dpSince.Value.ToShortDateString)
             EndDate = CDate(Today.ToShortDateString & " 11:59:59 PM")
