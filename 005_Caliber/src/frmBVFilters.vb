@@ -133,7 +133,7 @@ Public Class frmBVFilters
         Select Case cboDateRanges.SelectedIndex
             Case 1
                 ' this month
-                dStart = CStr(Today.Month) & "/1/" & CStr(Today.Year)
+                dStart = New Date(Today.Year, Today.Month, 1)
                 ' One second before the next month start gives the last second of this month. For
                 ' example, a start of 3/1 gives an end of 3/31 11:59:59 PM.
                 dEnd = DateAdd(DateInterval.Second, -1, DateAdd(DateInterval.Month, 1, dStart))
@@ -142,15 +142,15 @@ Public Class frmBVFilters
                 month = GetCurrentQuarter(Q1, Q2, Q3, Q4)
                 ' With quarters starting at 1, 4, 7 and 10, month never exceeds 10, so this always
                 ' uses the current year.
-                dStart = CStr(month) & "/1/" & IIf(month > 10, Today.Year - 1, Today.Year)
+                dStart = New Date(If(month > 10, Today.Year - 1, Today.Year), month, 1)
                 dEnd = DateAdd(DateInterval.Second, -1, DateAdd(DateInterval.Month, 3, dStart))
             Case 3
                 ' this year
-                dStart = "1/1/" & CStr(Today.Year)
+                dStart = New Date(Today.Year, 1, 1)
                 dEnd = DateAdd(DateInterval.Second, -1, DateAdd(DateInterval.Year, 1, dStart))
             Case 4
                 ' last month
-                dStart = DateAdd(DateInterval.Month, -1, CDate(CStr(Today.Month) & "/1/" & CStr(Today.Year)))
+                dStart = DateAdd(DateInterval.Month, -1, New Date(Today.Year, Today.Month, 1))
                 dEnd = DateAdd(DateInterval.Second, -1, DateAdd(DateInterval.Month, 1, dStart))
             Case 5
                 ' last quarter
@@ -160,11 +160,11 @@ Public Class frmBVFilters
                 ' Only a wrapped month (Q1 minus 3 gives 10) falls in the previous year. For
                 ' example, in February: 1 - 3 + 12 = 10, so the range is 10/1 of last year to
                 ' 12/31 11:59:59 PM.
-                dStart = CStr(month) & "/1/" & IIf(month >= 10, Today.Year - 1, Today.Year)
+                dStart = New Date(If(month >= 10, Today.Year - 1, Today.Year), month, 1)
                 dEnd = DateAdd(DateInterval.Second, -1, DateAdd(DateInterval.Month, 3, dStart))
             Case 6
                 ' last year
-                dStart = DateAdd(DateInterval.Year, -1, CDate("1/1/" & CStr(Today.Year)))
+                dStart = DateAdd(DateInterval.Year, -1, New Date(Today.Year, 1, 1))
                 dEnd = DateAdd(DateInterval.Second, -1, DateAdd(DateInterval.Year, 1, dStart))
             Case 8
                 dEnd = (Today.ToShortDateString & " 11:59:59 PM")
