@@ -77,7 +77,7 @@ Partial Class frmDelinquencyProcess
         Me.Panel1 = New System.Windows.Forms.Panel()
         Me.btnClose = New ControlsLib.DJButton()
         Me.btnSave = New ControlsLib.DJButton()
-        Me.BarManager1 = New DevExpress.XtraBars.BarManager()
+        Me.BarManager1 = New DevExpress.XtraBars.BarManager(Me.components)
         Me.Bar1 = New DevExpress.XtraBars.Bar()
         Me.BarButtonItem3 = New DevExpress.XtraBars.BarButtonItem()
         Me.PopupMenu1 = New DevExpress.XtraBars.PopupMenu()
