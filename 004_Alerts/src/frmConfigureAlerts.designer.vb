@@ -43,7 +43,7 @@ Partial Class frmConfigureAlerts
         Me.tsMainContainer = New DevExpress.XtraBars.StandaloneBarDockControl()
         Me.btnTest = New ControlsLib.DJButton()
         Me.btnClose = New ControlsLib.DJButton()
-        Me.barMain = New DevExpress.XtraBars.BarManager()
+        Me.barMain = New DevExpress.XtraBars.BarManager(Me.components)
         Me.tsMain = New DevExpress.XtraBars.Bar()
         Me.tsbAdd = New DevExpress.XtraBars.BarButtonItem()
         Me.tsbEdit = New DevExpress.XtraBars.BarButtonItem()
