@@ -23,7 +23,8 @@ Partial Class frmApplicants
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmApplicants))
-        Me.BarManager1 = New DevExpress.XtraBars.BarManager()
+        Me.components = New System.ComponentModel.Container()
+        Me.BarManager1 = New DevExpress.XtraBars.BarManager(Me.components)
         Me.Bar1 = New DevExpress.XtraBars.Bar()
         Me.tsbNewApplicant = New DevExpress.XtraBars.BarButtonItem()
         Me.tsbEditApplicant = New DevExpress.XtraBars.BarButtonItem()
