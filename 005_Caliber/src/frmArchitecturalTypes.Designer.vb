@@ -34,7 +34,7 @@ Partial Class frmArchitecturalTypes
         Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.pnlFeeTypes = New DevExpress.XtraEditors.PanelControl()
         Me.tsMainContainer = New DevExpress.XtraBars.StandaloneBarDockControl()
-        Me.barMain = New DevExpress.XtraBars.BarManager()
+        Me.barMain = New DevExpress.XtraBars.BarManager(Me.components)
         Me.tsMain = New DevExpress.XtraBars.Bar()
         Me.tsbAdd = New DevExpress.XtraBars.BarButtonItem()
         Me.tsbEdit = New DevExpress.XtraBars.BarButtonItem()
