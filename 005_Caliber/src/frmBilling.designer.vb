@@ -32,7 +32,7 @@ Partial Class frmBilling
         Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnCancel = New ControlsLib.DJButton()
         Me.chkAutoApply = New ControlsLib.TGCheckBox()
-        Me.BarManager1 = New DevExpress.XtraBars.BarManager()
+        Me.BarManager1 = New DevExpress.XtraBars.BarManager(Me.components)
         Me.Bar1 = New DevExpress.XtraBars.Bar()
         Me.bbiSOrt = New DevExpress.XtraBars.BarButtonItem()
         Me.bbiSaveSession = New DevExpress.XtraBars.BarButtonItem()
