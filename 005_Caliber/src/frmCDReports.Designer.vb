@@ -40,7 +40,7 @@ Partial Class frmCDReports
         Me.btnReload = New ControlsLib.DJButton()
         Me.Panel1 = New System.Windows.Forms.Panel()
         Me.tsMainContainer = New DevExpress.XtraBars.StandaloneBarDockControl()
-        Me.barMain = New DevExpress.XtraBars.BarManager()
+        Me.barMain = New DevExpress.XtraBars.BarManager(Me.components)
         Me.tsMain = New DevExpress.XtraBars.Bar()
         Me.tsbView = New DevExpress.XtraBars.BarButtonItem()
         Me.barDockControlTop = New DevExpress.XtraBars.BarDockControl()
