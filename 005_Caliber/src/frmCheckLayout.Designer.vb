@@ -123,7 +123,7 @@ Partial Class frmCheckLayout
         Me.ToolTip1 = New System.Windows.Forms.ToolTip()
         Me.pbDY = New System.Windows.Forms.PictureBox()
         Me.ImageList2 = New System.Windows.Forms.ImageList(Me.components)
-        Me.BarManager1 = New DevExpress.XtraBars.BarManager()
+        Me.BarManager1 = New DevExpress.XtraBars.BarManager(Me.components)
         Me.Bar1 = New DevExpress.XtraBars.Bar()
         Me.tsbSave = New DevExpress.XtraBars.BarButtonItem()
         Me.tsbEdit = New DevExpress.XtraBars.BarButtonItem()
