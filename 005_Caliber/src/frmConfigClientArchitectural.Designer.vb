@@ -54,7 +54,7 @@ Partial Class frmConfigClientArchitectural
         Me.DataGridViewTextBoxColumn2 = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.DataGridViewTextBoxColumn4 = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.Label5 = New System.Windows.Forms.Label()
-        Me.barMain = New DevExpress.XtraBars.BarManager()
+        Me.barMain = New DevExpress.XtraBars.BarManager(Me.components)
         Me.tsMain = New DevExpress.XtraBars.Bar()
         Me.tsbConfigureProcessDX = New DevExpress.XtraBars.BarButtonItem()
         Me.barDockControlTop = New DevExpress.XtraBars.BarDockControl()
