@@ -7,7 +7,8 @@ Partial Class frmDepositEntry
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmDepositEntry))
-        Me.BarManager1 = New DevExpress.XtraBars.BarManager()
+        Me.components = New System.ComponentModel.Container()
+        Me.BarManager1 = New DevExpress.XtraBars.BarManager(Me.components)
         Me.Bar1 = New DevExpress.XtraBars.Bar()
         Me.tsbARDeposits = New DevExpress.XtraBars.BarButtonItem()
         Me.tsbGLDeposits = New DevExpress.XtraBars.BarButtonItem()
