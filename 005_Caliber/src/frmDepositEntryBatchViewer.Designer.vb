@@ -23,7 +23,8 @@ Partial Class frmDepositEntryBatchViewer
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmDepositEntryBatchViewer))
-        Me.BarManager1 = New DevExpress.XtraBars.BarManager()
+        Me.components = New System.ComponentModel.Container()
+        Me.BarManager1 = New DevExpress.XtraBars.BarManager(Me.components)
         Me.Bar1 = New DevExpress.XtraBars.Bar()
         Me.tsbCheckAll = New DevExpress.XtraBars.BarButtonItem()
         Me.tsbUncheckAll = New DevExpress.XtraBars.BarButtonItem()
