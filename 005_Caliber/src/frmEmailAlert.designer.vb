@@ -54,7 +54,7 @@ Partial Class frmEmailAlert
         Me.Panel1 = New System.Windows.Forms.Panel()
         Me.SplitContainer1 = New System.Windows.Forms.SplitContainer()
         Me.txtBody = New DevExpress.XtraEditors.MemoEdit()
-        Me.barMain = New DevExpress.XtraBars.BarManager()
+        Me.barMain = New DevExpress.XtraBars.BarManager(Me.components)
         Me.msMain = New DevExpress.XtraBars.Bar()
         Me.msbFile = New DevExpress.XtraBars.BarButtonItem()
         Me.popFile = New DevExpress.XtraBars.PopupMenu()
