@@ -71,7 +71,7 @@ Partial Class frmDataMapperChartOfAccounts
         Me.rdoInsertAny = New System.Windows.Forms.RadioButton()
         Me.rdoInsertOnly = New System.Windows.Forms.RadioButton()
         Me.rdoAllowUpdate = New System.Windows.Forms.RadioButton()
-        Me.BarManager1 = New DevExpress.XtraBars.BarManager()
+        Me.BarManager1 = New DevExpress.XtraBars.BarManager(Me.components)
         Me.BarMain = New DevExpress.XtraBars.Bar()
         Me.bbiFile = New DevExpress.XtraBars.BarButtonItem()
         Me.pumFile = New DevExpress.XtraBars.PopupMenu()
