@@ -69,7 +69,7 @@ Partial Class frmDataMapperLockbox
         Me.ndIgnoreLast = New ControlsLib.DJNumericUpDown()
         Me.chkIgnoreLastRows = New ControlsLib.TGCheckBox()
         Me.Button1 = New ControlsLib.DJButton()
-        Me.BarManager1 = New DevExpress.XtraBars.BarManager()
+        Me.BarManager1 = New DevExpress.XtraBars.BarManager(Me.components)
         Me.BarMain = New DevExpress.XtraBars.Bar()
         Me.bbiFile = New DevExpress.XtraBars.BarButtonItem()
         Me.pumFile = New DevExpress.XtraBars.PopupMenu()
