@@ -37,7 +37,7 @@ Partial Class frmCentralDisbursing
         Me.mniCheckRegister = New System.Windows.Forms.ToolStripMenuItem()
         Me.pnlCOAContainer = New System.Windows.Forms.Panel()
         Me.tsMainContainer = New DevExpress.XtraBars.StandaloneBarDockControl()
-        Me.barMain = New DevExpress.XtraBars.BarManager()
+        Me.barMain = New DevExpress.XtraBars.BarManager(Me.components)
         Me.tsMain = New DevExpress.XtraBars.Bar()
         Me.tsbViewDX = New DevExpress.XtraBars.BarButtonItem()
         Me.tsbPrintDX = New DevExpress.XtraBars.BarButtonItem()
