@@ -72,7 +72,7 @@ Partial Class frmVendorCredits
         Me.rdoOtherpayess = New System.Windows.Forms.RadioButton()
         Me.cmbEmployees = New ControlsLib.BMComboBox()
         Me.cmbOtherPayees = New ControlsLib.BMComboBox()
-        Me.barMain = New DevExpress.XtraBars.BarManager()
+        Me.barMain = New DevExpress.XtraBars.BarManager(Me.components)
         Me.tsCredits = New DevExpress.XtraBars.Bar()
         Me.tsCreditsEdit = New DevExpress.XtraBars.BarButtonItem()
         Me.barDockControlTop = New DevExpress.XtraBars.BarDockControl()
