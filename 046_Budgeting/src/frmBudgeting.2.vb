@@ -57,7 +57,7 @@ Partial Public Class frmBudgeting
         Me.dgBudget = New ControlsLib.BMDataGridView()
         Me.gvBudget = New DevExpress.XtraGrid.Views.Grid.GridView()
         Me.ContextMenuStrip2 = New System.Windows.Forms.ContextMenuStrip()
-        Me.BarManager1 = New DevExpress.XtraBars.BarManager()
+        Me.BarManager1 = New DevExpress.XtraBars.BarManager(Me.components)
         Me.Bar2 = New DevExpress.XtraBars.Bar()
         Me.BarButtonItem10 = New DevExpress.XtraBars.BarButtonItem()
         Me.FilePopupMenu = New DevExpress.XtraBars.PopupMenu()
