@@ -65,7 +65,7 @@ Partial Class frmEmailAlert
         Me.Label9 = New System.Windows.Forms.Label()
         Me.txtBCC = New ControlsLib.DJTextBox()
         Me.Label10 = New System.Windows.Forms.Label()
-        Me.barMain = New DevExpress.XtraBars.BarManager()
+        Me.barMain = New DevExpress.XtraBars.BarManager(Me.components)
         Me.msMain = New DevExpress.XtraBars.Bar()
         Me.msMainFile = New DevExpress.XtraBars.BarButtonItem()
         Me.popFile = New DevExpress.XtraBars.PopupMenu()
