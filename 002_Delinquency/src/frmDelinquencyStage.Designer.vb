@@ -28,7 +28,7 @@ Partial Class frmDelinquencyStage
         Me.colDesc = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colOptional = New System.Windows.Forms.DataGridViewCheckBoxColumn()
         Me.colFill = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.cmFees = New System.Windows.Forms.ContextMenuStrip()
+        Me.cmFees = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.mniAddFee = New System.Windows.Forms.ToolStripMenuItem()
         Me.mniEditFee = New System.Windows.Forms.ToolStripMenuItem()
         Me.mniDeleteFee = New System.Windows.Forms.ToolStripMenuItem()
