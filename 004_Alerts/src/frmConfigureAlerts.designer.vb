@@ -29,7 +29,7 @@ Partial Class frmConfigureAlerts
         Me.colDisplayName = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colTime = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colAlertText = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.cmConfig = New System.Windows.Forms.ContextMenuStrip()
+        Me.cmConfig = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.cmConfigAdd = New System.Windows.Forms.ToolStripMenuItem()
         Me.cmConfigEdit = New System.Windows.Forms.ToolStripMenuItem()
         Me.cmConfigDelete = New System.Windows.Forms.ToolStripMenuItem()
