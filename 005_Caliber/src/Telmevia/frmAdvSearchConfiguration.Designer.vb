@@ -35,7 +35,7 @@ Partial Class frmAdvSearchConfiguration
         Me.clstFields = New ControlsLib.TGCheckedListBox()
         Me.Label3 = New System.Windows.Forms.Label()
         Me.lstTextboxes = New ControlsLib.TGListBox()
-        Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip()
+        Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.AddSearchTextboxToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.DeleteToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.Label2 = New System.Windows.Forms.Label()
