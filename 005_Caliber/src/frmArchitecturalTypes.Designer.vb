@@ -25,7 +25,7 @@ Partial Class frmArchitecturalTypes
         Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmArchitecturalTypes))
         Me.lstFeeTypes = New ControlsLib.TGListBox()
-        Me.cmTypes = New System.Windows.Forms.ContextMenuStrip()
+        Me.cmTypes = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.AddFeeTypeToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.EditFeeTypeToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.DeleteFeeTypeToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
