@@ -25,7 +25,7 @@ Partial Class frmBilling
         Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmBilling))
         Me.dgMain = New ControlsLib.BMDataGridView()
-        Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip()
+        Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.RemoveEntryToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.gvmain = New DevExpress.XtraGrid.Views.Grid.GridView()
         Me.btnPost = New ControlsLib.DJButton()
