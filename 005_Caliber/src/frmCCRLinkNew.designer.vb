@@ -34,7 +34,7 @@ Partial Class frmCCRLinkNew
         Me.colCode = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colPage = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colText = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip()
+        Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.SelectToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ViewToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.btnSave = New ControlsLib.DJButton()
