@@ -49,7 +49,7 @@ Partial Class frmCommonAreas
         Me.dgMain = New ControlsLib.DJDataGridView()
         Me.colName = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colDescription = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip()
+        Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.NewMaintenanceIssueToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.NewAdhocMaintenanceIssueToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripSeparator()
