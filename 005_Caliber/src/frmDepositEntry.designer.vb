@@ -46,7 +46,7 @@ Partial Class frmDepositEntry
         Me.txtRefNumber = New DevExpress.XtraEditors.TextEdit()
         Me.lblRefNumber = New DevExpress.XtraEditors.LabelControl()
         Me.gcBatch = New DevExpress.XtraGrid.GridControl()
-        Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip()
+        Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.EditToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.DeleteToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripSeparator()
