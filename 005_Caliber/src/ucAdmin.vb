@@ -56,7 +56,7 @@ Partial Public Class ucAdmin
     Private Sub InitializeComponent()
 		Me.components = New System.ComponentModel.Container()
 		Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ucAdmin))
-		Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip()
+		Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
 		Me.mnuAddDivision = New System.Windows.Forms.ToolStripMenuItem()
 		Me.mnuAddClient = New System.Windows.Forms.ToolStripMenuItem()
 		Me.mnuAddGroup = New System.Windows.Forms.ToolStripMenuItem()
