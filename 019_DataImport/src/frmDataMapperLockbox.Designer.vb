@@ -45,7 +45,7 @@ Partial Class frmDataMapperLockbox
         Me.Transform = New System.Windows.Forms.DataGridViewImageColumn()
         Me.Filler = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.pnlLines = New System.Windows.Forms.Panel()
-        Me.cmLines = New System.Windows.Forms.ContextMenuStrip()
+        Me.cmLines = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.mniDeleteSelected = New System.Windows.Forms.ToolStripMenuItem()
         Me.mniClearAll = New System.Windows.Forms.ToolStripMenuItem()
         Me.btnTest = New ControlsLib.DJButton()
