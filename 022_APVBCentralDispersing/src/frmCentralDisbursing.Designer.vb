@@ -25,7 +25,7 @@ Partial Class frmCentralDisbursing
         Me.colName = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colType = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colBalance = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.cmMain = New System.Windows.Forms.ContextMenuStrip()
+        Me.cmMain = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.OpenToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.NewToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.EditToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
