@@ -41,7 +41,7 @@ Partial Class ucDocumentsGeneral
         Me.dgDocs = New ControlsLib.DJWindowsDataGridView()
         Me.colFile = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colSize = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.cmMain = New System.Windows.Forms.ContextMenuStrip()
+        Me.cmMain = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.cmMainAdd = New System.Windows.Forms.ToolStripMenuItem()
         Me.cmMainDelete = New System.Windows.Forms.ToolStripMenuItem()
         Me.BarDockControl5 = New DevExpress.XtraBars.BarDockControl()
