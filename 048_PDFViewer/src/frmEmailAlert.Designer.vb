@@ -56,7 +56,7 @@ Partial Class frmEmailAlert
         Me.chkCreateNote = New ControlsLib.TGCheckBox()
         Me.ofd = New System.Windows.Forms.OpenFileDialog()
         Me.pnlAttachments = New System.Windows.Forms.Panel()
-        Me.cmnuAttachments = New System.Windows.Forms.ContextMenuStrip()
+        Me.cmnuAttachments = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.RemoveToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.RemoveAllToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.Label3 = New System.Windows.Forms.Label()
