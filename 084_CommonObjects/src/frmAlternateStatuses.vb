@@ -133,8 +133,9 @@ Public Class frmAlternateStatuses
          ' Reloads the selected entry's text, discarding what was typed.
          Me.lstStatuses_SelectedIndexChanged(Me, EventArgs.Empty)
       ElseIf (Me.mCurrActionType = StatusActionType.Add) Then
-         ' Clearing the selection also empties the text box through SelectedIndexChanged.
+         ' Clearing the selection and the text box discards what was typed.
          Me.lstStatuses.SelectedItem = Nothing
+         Me.txtStatus.Text = String.Empty
       End If
       Me.mCurrActionType = StatusActionType.NONE
       ' btnCancel carries DialogResult Cancel from the designer, so without this reset every
