@@ -36,7 +36,7 @@ Partial Class frmMatchOwner
         Me.pbMain = New System.Windows.Forms.PictureBox()
         Me.dgMain = New ControlsLib.BMDataGridView()
         Me.gvMain = New DevExpress.XtraGrid.Views.Grid.GridView()
-        Me.ToolTip1 = New System.Windows.Forms.ToolTip()
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.pnlMain = New System.Windows.Forms.Panel()
         Me.lblMain = New System.Windows.Forms.Label()
         Me.Panel1.SuspendLayout()
