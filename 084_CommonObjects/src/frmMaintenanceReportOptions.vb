@@ -289,29 +289,29 @@ Public Class frmMaintenanceReportOptions
                 dt_Start = (DateAdd(DateInterval.Day, -7, DateAdd(DateInterval.Day, (1 - Weekday(Now, FirstDayOfWeek.Sunday)), Now))).ToShortDateString
                 dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Day, 7, dt_Start)) & " 11:59:59 PM"
             Case DateOptions.ThisMonth
-                dt_Start = CDate(Now.Month & "/1/" & Now.Year).ToShortDateString
+                dt_Start = New Date(Now.Year, Now.Month, 1).ToShortDateString
                 dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Month, 1, dt_Start)) & " 11:59:59 PM"
             Case DateOptions.LastMonth
                 ' DateAdd crosses the year boundary, so in January this gives December 1 of the
                 ' previous year.
-                dt_Start = DateAdd(DateInterval.Month, -1, CDate(Now.Month & "/1/" & Now.Year)).ToShortDateString
+                dt_Start = DateAdd(DateInterval.Month, -1, New Date(Now.Year, Now.Month, 1)).ToShortDateString
                 dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Month, 1, dt_Start)) & " 11:59:59 PM"
             Case DateOptions.ThisQuarter
                 ' Choose maps month 1-12 to the first month of its quarter. May (5) gives 4, so
                 ' the start is April 1 and the end below is June 30 at 11:59:59 PM.
-                dt_Start = CDate(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10) & "/1/" & Now.Year).ToShortDateString
+                dt_Start = New Date(Now.Year, CInt(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10)), 1).ToShortDateString
                 dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Quarter, 1, dt_Start)) & " 11:59:59 PM"
             Case DateOptions.LastQuarter
                 ' This goes one quarter back from this quarter's start. In February that is 1/1
                 ' minus a quarter, October 1 of the previous year, ending December 31.
-                dt_Start = DateAdd(DateInterval.Quarter, -1, CDate(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10) & "/1/" & Now.Year)).ToShortDateString
+                dt_Start = DateAdd(DateInterval.Quarter, -1, New Date(Now.Year, CInt(Choose(Now.Month, 1, 1, 1, 4, 4, 4, 7, 7, 7, 10, 10, 10)), 1)).ToShortDateString
                 dt_End = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Quarter, 1, dt_Start)) & " 11:59:59 PM"
             Case DateOptions.ThisYear
-                dt_Start = CDate("1/1/" & Now.Year).ToShortDateString
-                dt_End = CDate("12/31/" & Now.Year) & " 11:59:59 PM"
+                dt_Start = New Date(Now.Year, 1, 1).ToShortDateString
+                dt_End = New Date(Now.Year, 12, 31) & " 11:59:59 PM"
             Case DateOptions.LastYear
-                dt_Start = CDate("1/1/" & Now.Year - 1).ToShortDateString
-                dt_End = CDate("12/31/" & Now.Year - 1) & " 11:59:59 PM"
+                dt_Start = New Date(Now.Year - 1, 1, 1).ToShortDateString
+                dt_End = New Date(Now.Year - 1, 12, 31) & " 11:59:59 PM"
             Case DateOptions.Since
                 ' dpSince starts at 1900-01-01 from the designer, so an untouched Since picker
                 ' reaches back to that date.
