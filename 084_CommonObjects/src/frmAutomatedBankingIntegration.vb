@@ -526,6 +526,9 @@ Public Class frmAutomatedBankingIntegration
         ElseIf Me.cmbIntervalType.SelectedItem Is Nothing Then
             erMsg = "You must select an interval type output before proceeding."
             b = False
+        ElseIf CType(Me.cmbIntervalType.SelectedItem, ComboObj).ID = ScheduleIntervals.MonthlyAt AndAlso Me.cmbDayOfMonth.SelectedItem Is Nothing Then
+            erMsg = "You must select a day of the month before proceeding."
+            b = False
         ElseIf chkProcessLockbox.Checked = False And chkProcessTransactions.Checked = False And chkAlertForNewStatements.Checked = False Then
             erMsg = "You must select at least one of the processes (Lockbox, Transactions, Bank Statement Alerts) before proceeding."
             b = False
