@@ -581,6 +581,9 @@ Partial Public Class FrmCouponQueueSchedulerSettings
         If cmbIntervalType.SelectedItem Is Nothing Then
             erMsg = "You must select an interval type output before proceeding."
             Return False
+        ElseIf CType(cmbIntervalType.SelectedItem, ComboObj).ID = Enums.ScheduleIntervals.Every_X_month_at_specified_time AndAlso cmbDayOfMonth.SelectedItem Is Nothing Then
+            erMsg = "You must select a day of the month before proceeding."
+            Return False
         ElseIf Me.txtNamingConvention.Text.Trim = "" Then
             erMsg = "You must enter a CouponQueue naming convention before proceeding."
             Return False
