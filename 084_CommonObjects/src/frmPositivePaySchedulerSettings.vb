@@ -627,6 +627,10 @@ Public Class frmPositivePaySchedulerSettings
             erMsg = "You must select an interval type output before proceeding."
             Return False
         End If
+        If CType(cmbIntervalType.SelectedItem, ComboObj).ID = ScheduleIntervals.MonthlyAtSpecifiedTime AndAlso cmbDayOfMonth.SelectedItem Is Nothing Then
+            erMsg = "You must select a day of the month before proceeding."
+            Return False
+        End If
         If txtNamingConvention.Text.Trim = "" Then
             erMsg = "You must enter a PositivePay naming convention before proceeding."
             Return False
