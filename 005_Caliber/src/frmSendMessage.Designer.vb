@@ -22,6 +22,7 @@ Partial Class frmSendMessage
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmSendMessage))
         Dim OptionsSpelling1 As DevExpress.XtraSpellChecker.OptionsSpelling = New DevExpress.XtraSpellChecker.OptionsSpelling()
         Me.grpUsers = New DevExpress.XtraEditors.GroupControl()
@@ -31,7 +32,7 @@ Partial Class frmSendMessage
         Me.btnCollapse = New System.Windows.Forms.ToolStripButton()
         Me.grpMessage = New DevExpress.XtraEditors.GroupControl()
         Me.txtMessage = New DevExpress.XtraEditors.MemoEdit()
-        Me.tip = New System.Windows.Forms.ToolTip()
+        Me.tip = New System.Windows.Forms.ToolTip(Me.components)
         Me.btnCancel = New ControlsLib.DJButton()
         Me.btnSend = New ControlsLib.DJButton()
         Me.btnSchedule = New ControlsLib.DJButton()
