@@ -22,6 +22,7 @@ Partial Class ucSearchGL
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ucSearchGL))
         Me.pnlGL = New DevExpress.XtraEditors.PanelControl()
         Me.cboClients = New DevExpress.XtraEditors.LookUpEdit()
@@ -31,7 +32,7 @@ Partial Class ucSearchGL
         Me.lblRows = New DevExpress.XtraEditors.LabelControl()
         Me.lblLastName = New DevExpress.XtraEditors.LabelControl()
         Me.lblClient = New DevExpress.XtraEditors.LabelControl()
-        Me.ToolTip1 = New System.Windows.Forms.ToolTip()
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.gcMain = New DevExpress.XtraGrid.GridControl()
         Me.gvMain = New DevExpress.XtraGrid.Views.Grid.GridView()
         Me.switchClientStyle = New DevExpress.XtraEditors.ToggleSwitch()
