@@ -22,6 +22,7 @@ Partial Class ucSearchOwner
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ucSearchOwner))
         Me.pnlAR = New DevExpress.XtraEditors.PanelControl()
         Me.pbGear = New DevExpress.XtraEditors.PictureEdit()
@@ -49,7 +50,7 @@ Partial Class ucSearchOwner
         Me.lblLastName = New DevExpress.XtraEditors.LabelControl()
         Me.txtFirstName = New DevExpress.XtraEditors.TextEdit()
         Me.lblFirstName = New DevExpress.XtraEditors.LabelControl()
-        Me.ToolTip1 = New System.Windows.Forms.ToolTip()
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.gcMain = New DevExpress.XtraGrid.GridControl()
         Me.gvMain = New DevExpress.XtraGrid.Views.Grid.GridView()
         CType(Me.pnlAR, System.ComponentModel.ISupportInitialize).BeginInit()
