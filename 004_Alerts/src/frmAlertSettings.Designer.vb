@@ -36,7 +36,7 @@ Partial Class frmAlertSettings
         Me.txtAlertIntervals = New ControlsLib.DJTextBox()
         Me.lblAlertIntervals = New System.Windows.Forms.Label()
         Me.lblTime = New System.Windows.Forms.Label()
-        Me.tTip = New System.Windows.Forms.ToolTip()
+        Me.tTip = New System.Windows.Forms.ToolTip(Me.components)
         Me.chkEnableAlerts = New ControlsLib.TGCheckBox()
         Me.pnlAlerts = New DevExpress.XtraEditors.PanelControl()
         CType(Me.btnSave, System.ComponentModel.ISupportInitialize).BeginInit()
