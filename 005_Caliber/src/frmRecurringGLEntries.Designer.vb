@@ -37,7 +37,7 @@ Partial Class frmRecurringGLEntries
         Me.EditRecurringJournalEntryToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.RemoveFromRecurringListToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.GenerateJournalEntryToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolTip1 = New System.Windows.Forms.ToolTip()
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.Panel1 = New System.Windows.Forms.Panel()
         Me.chkCatUncheckAll = New ControlsLib.TGCheckBox()
         Me.chkCatCheckAll = New ControlsLib.TGCheckBox()
