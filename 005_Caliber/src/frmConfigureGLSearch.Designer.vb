@@ -31,7 +31,7 @@ Partial Class frmConfigureGLSearch
         Me.btnCancel = New ControlsLib.DJButton()
         Me.clstResultsColumns = New ControlsLib.TGCheckedListBox()
         Me.Label2 = New System.Windows.Forms.Label()
-        Me.ToolTip1 = New System.Windows.Forms.ToolTip()
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.chkUseClientCode = New ControlsLib.TGCheckBox()
         CType(Me.pbColumnsMoveDown, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.pbColumnsMoveUp, System.ComponentModel.ISupportInitialize).BeginInit()
