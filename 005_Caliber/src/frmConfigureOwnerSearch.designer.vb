@@ -31,7 +31,7 @@ Partial Class frmConfigureOwnerSearch
         Me.clstResultsColumns = New ControlsLib.TGCheckedListBox()
         Me.Label2 = New System.Windows.Forms.Label()
         Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
-        Me.ToolTip1 = New System.Windows.Forms.ToolTip()
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.pbColumnsMoveDown = New System.Windows.Forms.PictureBox()
         Me.pbColumnsMoveUp = New System.Windows.Forms.PictureBox()
         Me.pbSearchMoveDown = New System.Windows.Forms.PictureBox()
