@@ -54,12 +54,12 @@ Public Class frmReportOptionsBudgetSelect
             Dim d As Integer = dtpFrom.Value.Day
             Dim y As Integer = dtpFrom.Value.Year
             Dim pickMe As Boolean = False
-            If iNull(R("Year")) < y Then
-                ' Any earlier-year budget is listed only when mFYStartMonth + report month exceeds
-                ' 12. Example: start month 7, August report date gives 7 + 8 = 15, so it is
-                ' listed. If the client load failed, mFYStartMonth stays 0 and earlier years are
-                ' never listed.
-                If (mFYStartMonth + m) > 12 Then
+            If iNull(R("Year")) = y - 1 Then
+                ' A previous-year budget is listed only when the report month falls before
+                ' mFYStartMonth. Example: start month 7, a March report date lists it, an August
+                ' one does not. If the client load failed, mFYStartMonth stays 0 and earlier years
+                ' are never listed.
+                If m < mFYStartMonth Then
                     pickMe = True
                 End If
             ElseIf iNull(R("Year")) = y Then
