@@ -425,10 +425,10 @@ Partial Public Class ARAgingReport
 						sb.Append("</body>")
 
 						sb.Append("<script type=""text/javascript"" language=""javascript"">")
-						sb.Append("   sCur.innerText = ' (" & mCurrcount & ")';")
-						sb.Append("   s30.innerText = ' (" & m30count & ")';")
-						sb.Append("   s60.innerText = ' (" & m60count & ")';")
-						sb.Append("   s90.innerText = ' (" & m90count & ")';")
+						sb.Append("   if (window.sCur) sCur.innerText = ' (" & mCurrcount & ")';")
+						sb.Append("   if (window.s30) s30.innerText = ' (" & m30count & ")';")
+						sb.Append("   if (window.s60) s60.innerText = ' (" & m60count & ")';")
+						sb.Append("   if (window.s90) s90.innerText = ' (" & m90count & ")';")
 						sb.Append("</script>")
 
 						sb.Append("</html>")
