@@ -671,19 +671,19 @@ Partial Public Class ARAgingDetailByPC
 
                         sb.Append("</body>")
                         sb.Append("<script type=""text/javascript"" language=""javascript"">")
-                        sb.Append("   sCur.innerText = ' (")
+                        sb.Append("   if (window.sCur) sCur.innerText = ' (")
                         sb.Append(countCurrent)
                         sb.Append(")';")
 
-                        sb.Append("   s30.innerText = ' (")
+                        sb.Append("   if (window.s30) s30.innerText = ' (")
                         sb.Append(count30)
                         sb.Append(")';")
 
-                        sb.Append("   s60.innerText = ' (")
+                        sb.Append("   if (window.s60) s60.innerText = ' (")
                         sb.Append(count60)
                         sb.Append(")';")
 
-                        sb.Append("   s90.innerText = ' (")
+                        sb.Append("   if (window.s90) s90.innerText = ' (")
                         sb.Append(count90)
                         sb.Append(")';")
                         sb.Append("</script>")
