@@ -285,14 +285,14 @@ Partial Public Class ARAgingReport
                                                     c.ColumnType = UserReportDefinition.ColumnTypes.ARAgingCurrentDue Or _
                                                     c.ColumnType = UserReportDefinition.ColumnTypes.ARAgingTotalDue) Then
                                             ' IndexOf is a position in the full URDColumns1 list,
-                                            ' excluded columns included, so the column found here
-                                            ' may be one that is not shown. The backward walk
-                                            ' skips Blank entries. Example: columns Unit, Blank,
-                                            ' Blank, TotalDue give index 3. Index 2 is Blank, so
+                                            ' excluded columns included, so the backward walk skips
+                                            ' excluded and Blank entries. Example: columns Unit,
+                                            ' Blank, Blank, TotalDue give index 3. Index 2 is Blank, so
                                             ' y=2 reads index 1 (Blank) and y=3 reads index 0, so
                                             ' lastCType becomes Unit.
                                             If mURD.URDColumns1.IndexOf(c) > 0 Then
-                                                lastCType = CType(mURD.URDColumns1.Item(mURD.URDColumns1.IndexOf(c) - 1), UserReportDefinition.URDCol).ColumnType
+                                                Dim lc As UserReportDefinition.URDCol = CType(mURD.URDColumns1.Item(mURD.URDColumns1.IndexOf(c) - 1), UserReportDefinition.URDCol)
+                                                lastCType = If(lc.Include, lc.ColumnType, UserReportDefinition.ColumnTypes.Blank)
                                                 If lastCType = UserReportDefinition.ColumnTypes.Blank Then
                                                     ' If only Blank columns precede the amount column,
                                                     ' the walk indexes below zero and throws. The
@@ -302,7 +302,8 @@ Partial Public Class ARAgingReport
                                                     Try
                                                         Dim y As Integer = 2
                                                         While lastCType = UserReportDefinition.ColumnTypes.Blank
-                                                            lastCType = CType(mURD.URDColumns1.Item(mURD.URDColumns1.IndexOf(c) - y), UserReportDefinition.URDCol).ColumnType
+                                                            lc = CType(mURD.URDColumns1.Item(mURD.URDColumns1.IndexOf(c) - y), UserReportDefinition.URDCol)
+                                                            lastCType = If(lc.Include, lc.ColumnType, UserReportDefinition.ColumnTypes.Blank)
                                                             y += 1
                                                         End While
                                                     Catch ex As Exception
