@@ -372,23 +372,25 @@ Public Class ARAgingReportByCCSingle
                                             If uc.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then TitleGroup = uc.ColumnType
                                             ' Worked out once, on the first rendered row, at the
                                             ' first included amount column. The result is the type
-                                            ' of the nearest earlier non-Blank entry in
-                                            ' URDColumns1. Earlier entries are checked whether or
-                                            ' not they are included.
+                                            ' of the nearest earlier included non-Blank entry in
+                                            ' URDColumns1.
                                             If Not bLastGrpLineDone AndAlso (uc.ColumnType = UserReportDefinition.ColumnTypes.ARAging30day Or uc.ColumnType = UserReportDefinition.ColumnTypes.ARAging60day Or uc.ColumnType = UserReportDefinition.ColumnTypes.ARAging90day Or uc.ColumnType = UserReportDefinition.ColumnTypes.ARAgingCurrentDue Or uc.ColumnType = UserReportDefinition.ColumnTypes.ARAgingTotalDue) Then
                                                 If mURD.URDColumns1.IndexOf(uc) > 0 Then
-                                                    LastTitleGroup = DirectCast(mURD.URDColumns1(mURD.URDColumns1.IndexOf(uc) - 1), UserReportDefinition.URDCol).ColumnType
+                                                    Dim lc As UserReportDefinition.URDCol = DirectCast(mURD.URDColumns1(mURD.URDColumns1.IndexOf(uc) - 1), UserReportDefinition.URDCol)
+                                                    LastTitleGroup = If(lc.Include, lc.ColumnType, UserReportDefinition.ColumnTypes.Blank)
                                                     If LastTitleGroup = UserReportDefinition.ColumnTypes.Blank Then
-                                                        ' If every earlier entry is Blank, the index walks
-                                                        ' below zero. The out-of-range exception is
-                                                        ' swallowed and LastTitleGroup stays Blank.
+                                                        ' If every earlier entry is Blank or excluded, the
+                                                        ' index walks below zero and LastTitleGroup returns
+                                                        ' to ARAgingTransactionAccount.
                                                         Try
                                                             Dim j As Integer = 2
                                                             While LastTitleGroup = UserReportDefinition.ColumnTypes.Blank
-                                                                LastTitleGroup = DirectCast(mURD.URDColumns1(mURD.URDColumns1.IndexOf(uc) - j), UserReportDefinition.URDCol).ColumnType
+                                                                lc = DirectCast(mURD.URDColumns1(mURD.URDColumns1.IndexOf(uc) - j), UserReportDefinition.URDCol)
+                                                                LastTitleGroup = If(lc.Include, lc.ColumnType, UserReportDefinition.ColumnTypes.Blank)
                                                                 j += 1
                                                             End While
                                                         Catch ex As Exception
+                                                            LastTitleGroup = UserReportDefinition.ColumnTypes.ARAgingTransactionAccount
                                                         End Try
                                                     End If
                                                     bLastGrpLineDone = True
