@@ -135,8 +135,8 @@ Public Class ARAgingReportByPostingCodeSelectionCC
                             MySB.Append(oCol.HeaderAlign)
                             MySB.Append(""">")
                             MySB.Append(oCol.DisplayName)
-                            ' The empty spans with ids sCur, s30, s60 and s90 are filled by
-                            ' the script at the end of the report when ShowCounts is set.
+                            ' The empty spans with ids sCur, s30, s60 and s90 are filled with
+                            ' this page's counts when ShowCounts is set.
                             MySB.Append("<span id=""sCur""></span></th>")
                         Case UserReportDefinition.ColumnTypes.ARAging30day
                             MySB.Append("<th class=""")
@@ -426,6 +426,11 @@ Public Class ARAgingReportByPostingCodeSelectionCC
                         End Select
                     Next
                     MySB.Append("</tr>")
+                Else
+                    MySB.Replace("<span id=""sCur""></span>", "<span id=""sCur""> (" & mCurrcount.ToString & ")</span>")
+                    MySB.Replace("<span id=""s30""></span>", "<span id=""s30""> (" & m30count.ToString & ")</span>")
+                    MySB.Replace("<span id=""s60""></span>", "<span id=""s60""> (" & m60count.ToString & ")</span>")
+                    MySB.Replace("<span id=""s90""></span>", "<span id=""s90""> (" & m90count.ToString & ")</span>")
                 End If
                 MySB.Append("<tr><td>&nbsp;</td></tr>")
                 ' TotalsForCC has five slots: 0 = 30 days, 1 = 60 days, 2 = 90 days, 3 =
@@ -741,6 +746,11 @@ Public Class ARAgingReportByPostingCodeSelectionCC
                 MySB.Append(m90count)
                 MySB.Append("</td>")
                 MySB.Append("</tr>")
+            Else
+                MySB.Replace("<span id=""sCur""></span>", "<span id=""sCur""> (" & mCurrcount.ToString & ")</span>")
+                MySB.Replace("<span id=""s30""></span>", "<span id=""s30""> (" & m30count.ToString & ")</span>")
+                MySB.Replace("<span id=""s60""></span>", "<span id=""s60""> (" & m60count.ToString & ")</span>")
+                MySB.Replace("<span id=""s90""></span>", "<span id=""s90""> (" & m90count.ToString & ")</span>")
             End If
 
             MySB.Append("<tr><td>&nbsp;</td></tr>")
@@ -1233,31 +1243,8 @@ Public Class ARAgingReportByPostingCodeSelectionCC
 
             MySB.Append("</table>")
             MySB.Append(vbNewLine)
-            ' When ShowCounts is set, the pages get no count rows. Instead this script fills
-            ' the sCur, s30, s60 and s90 spans in the column headers. The values are those
-            ' left by the last cost center's page, because the counters are cleared before
-            ' each page.
-            If ShowCounts Then
-                MySB.Append("</body>")
-                MySB.Append("<script type=""text/javascript"" language=""javascript"">")
-                MySB.Append("   sCur.innerText = ' (")
-                MySB.Append(mCurrcount)
-                MySB.Append(")';")
-                MySB.Append("   s30.innerText = ' (")
-                MySB.Append(m30count)
-                MySB.Append(")';")
-                MySB.Append("   s60.innerText = ' (")
-                MySB.Append(m60count)
-                MySB.Append(")';")
-                MySB.Append("   s90.innerText = ' (")
-                MySB.Append(m90count)
-                MySB.Append(")';")
-                MySB.Append("</script>")
-                MySB.Append("</html>")
-            Else
-                MySB.Append("</body>")
-                MySB.Append("</html>")
-            End If
+            MySB.Append("</body>")
+            MySB.Append("</html>")
             ' The pages are appended after the document head written by RunHTMLReport.
             mHTML += MySB.ToString
         Catch ex As Exception
