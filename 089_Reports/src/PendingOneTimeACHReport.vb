@@ -183,11 +183,11 @@ Public Class PendingOneTimeACHReport
                             mText.Append("</td></tr></table>")
                             mText.Append("</table>")
                             mText.Append(vbCrLf)
-                            mHTML.Append("<"c)
+                            mText.Append("<p class=""break"">&nbsp;</p>")
                             mText.Append("<table width = ""100%"" border = ""0"">")
                             mText.Append(vbCrLf)
                             mText.Append("<tr><td><table width=""100%"" class=""bodyStyle"" cellspacing=""0"" cellpadding-left=""20"" border=""0"">")
-                            mHTML.Append("<"c)
+                            mText.Append("<tr><td colspan=""")
                             mText.Append(colSpan.ToString)
                             mText.Append(""">&nbsp;</td></tr>")
                         End If
