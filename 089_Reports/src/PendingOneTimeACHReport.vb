@@ -234,37 +234,37 @@ Public Class PendingOneTimeACHReport
                     mText.Append("<td align=""left"">")
                     mText.Append(System.Net.WebUtility.HtmlEncode(xNullFunctions.sNull(dr("UnitAccountNumber"))))
                     mText.Append("</td>")
-                    mText.Append("<td align=""left""&nbsp;</td>")
+                    mText.Append("<td align=""left"">&nbsp;</td>")
                     mText.Append("<td align=""left"">")
                     mText.Append(System.Net.WebUtility.HtmlEncode(xNullFunctions.sNull(dr("Name"))))
                     mText.Append("</td>")
-                    mText.Append("<td align=""left""&nbsp;</td>")
+                    mText.Append("<td align=""left"">&nbsp;</td>")
                     mText.Append("<td align=""left"">")
                     mText.Append(System.Net.WebUtility.HtmlEncode(xNullFunctions.sNull(dr("PPName"))))
                     mText.Append("</td>")
-                    mText.Append("<td align=""left""&nbsp;</td>")
+                    mText.Append("<td align=""left"">&nbsp;</td>")
                     mText.Append("<td align=""left"">")
                     mText.Append(System.Net.WebUtility.HtmlEncode(xNullFunctions.sNull(dr("UnitAddress1"))))
                     mText.Append("</td>")
-                    mText.Append("<td align=""left""&nbsp;</td>")
+                    mText.Append("<td align=""left"">&nbsp;</td>")
                     mText.Append("<td align=""left"">")
                     ' Routing and bank account numbers are stored encoded. They pass through
                     ' DECRYPT64 before HTML-encoding, and the report shows them in full.
                     mText.Append(System.Net.WebUtility.HtmlEncode(DECRYPT64(xNullFunctions.sNull(dr("RoutingNumber")))))
                     mText.Append("</td>")
-                    mText.Append("<td align=""left""&nbsp;</td>")
+                    mText.Append("<td align=""left"">&nbsp;</td>")
 
                     mText.Append("<td align=""left"">")
                     mText.Append(System.Net.WebUtility.HtmlEncode(DECRYPT64(xNullFunctions.sNull(dr("BankAccountNumber")))))
                     mText.Append("</td>")
-                    mText.Append("<td align=""left""&nbsp;</td>")
+                    mText.Append("<td align=""left"">&nbsp;</td>")
 
                     mText.Append("<td align=""right"">")
                     ' FormatCurrency uses the current culture. For example, 1234.5 prints as
                     ' "$1,234.50" under en-US.
                     mText.Append(FormatCurrency(xNullFunctions.decNull(dr("ManualAmount"))))
                     mText.Append("</td>")
-                    mText.Append("<td align=""left""&nbsp;</td>")
+                    mText.Append("<td align=""left"">&nbsp;</td>")
                     mText.Append("</tr>")
                     clientRowCount += 1
 
