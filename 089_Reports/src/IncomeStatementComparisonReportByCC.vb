@@ -269,14 +269,14 @@ Public Class IncomeStatementComparisonReportByCC
 
                         'ADD AN ENTER HERE
                         If iCounter <> mArCCIDS.Count - 1 Then
-                            mHTML.Append("<"c)
+                            mHTML &= "<p class=""break"">&nbsp;</p>"
                         End If
                     End If
                 Next iCounter
 
 
-                'ADD AN ENTER HERE
-                mHTML.Append("<"c)
+                'CLOSE THE PAGE
+                mHTML &= "</body></html>"
 
                 Return True
             Catch ex As Exception
