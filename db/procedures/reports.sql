@@ -955,10 +955,13 @@ CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesPCSummarySingleCC(p_clientid
 RETURNS TABLE (PostingCodeID integer, PostingCode varchar, TAcctID integer, Balance numeric(19,4))
 LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_pcsummary(p_clientid, p_prior, p_current, p_asof, p_cc) $$;
 
--- The posting code summary of the cost center aging reports.
+-- The posting code summary of the cost center aging reports, one row for each posting code and cost center.
 CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesPCSummaryCC(p_clientid integer, p_prior integer, p_current integer, p_asof timestamp)
-RETURNS TABLE (PostingCodeID integer, PostingCode varchar, TAcctID integer, Balance numeric(19,4))
-LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_pcsummary(p_clientid, p_prior, p_current, p_asof, 0) $$;
+RETURNS TABLE (PostingCodeID integer, PostingCode varchar, CostCenterID integer, Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT b.PostingCodeID, b.PostingCode, b.CostCenterID, sum(b.Balance)
+  FROM rep_ar_balances(p_clientid, p_prior, p_current, p_asof, 0, false, true, true, NULL) b GROUP BY 1, 2, 3 ORDER BY 2, 3;
+$$;
 
 -- Posting code summary by transaction account.
 CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesPCSummaryByTAcct(p_clientid integer, p_prior integer, p_current integer, p_asof timestamp)
@@ -982,8 +985,11 @@ LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_pcsummary(p_clientid, p_prior, p_
 
 -- The same in the cost center aging reports.
 CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesByRangePCSummaryCC(p_clientid integer, p_from timestamp, p_to timestamp, p_asof timestamp, p_prior integer, p_current integer)
-RETURNS TABLE (PostingCodeID integer, PostingCode varchar, TAcctID integer, Balance numeric(19,4))
-LANGUAGE sql STABLE AS $$ SELECT * FROM rep_ar_pcsummary(p_clientid, p_prior, p_current, p_asof, 0, p_from, p_to) $$;
+RETURNS TABLE (PostingCodeID integer, PostingCode varchar, CostCenterID integer, Balance numeric(19,4))
+LANGUAGE sql STABLE AS $$
+  SELECT b.PostingCodeID, b.PostingCode, b.CostCenterID, sum(b.Balance)
+  FROM rep_ar_balances(p_clientid, p_prior, p_current, p_asof, 0, false, true, true, NULL, p_from, p_to) b GROUP BY 1, 2, 3 ORDER BY 2, 3;
+$$;
 
 -- Range posting code summary by transaction account.
 CREATE OR REPLACE FUNCTION GetLateClientOpenBalancesByRangePCSummaryTAcctID(p_clientid integer, p_from timestamp, p_to timestamp, p_asof timestamp, p_prior integer, p_current integer)
