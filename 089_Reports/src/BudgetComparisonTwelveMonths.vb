@@ -188,8 +188,10 @@ AddBudget:
         LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "Shared.Report Execution", True)
         Dim sw = Stopwatch.StartNew()
         Try
-            ' This still uses the fiscal start month passed to the constructor, because
-            ' GenerateData has not yet reloaded it from the Clients table.
+            ' The client's stored fiscal start month is loaded first, so the approved-budget check
+            ' and the ranges below use the same year as GenerateData.
+            Dim fySql As String = "SELECT [FYStartMonth] FROM [Clients] WHERE [ClientID] = " & xNullFunctions.iNull(mClientID, 1,)
+            If Not Globals.DT.SelectScalarInteger(fySql, mFYMonth, erMsg) Then Return False
             Dim iPriorYear As Integer = mPostingEnd.Year
             Dim iPostingMonth As Int32 = mPostingEnd.Month
             If mFYMonth > mPostingEnd.Month Then iPriorYear = mPostingEnd.Year - 1
