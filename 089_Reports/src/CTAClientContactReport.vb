@@ -206,10 +206,10 @@ Public Class CTAClientContactReport
                         ' This cell is left empty under business_file_number.
                         sb.AppendLine("<td align=""center""></td>")
                         sb.Append("<td align=""left"">")
-                        sb.Append(xNullFunctions.sNull(row("Email"), 0, True))
+                        sb.Append(System.Net.WebUtility.HtmlEncode(xNullFunctions.sNull(row("Email"), 0, True)))
                         sb.AppendLine("</td>")
                         sb.Append("<td align=""left"">")
-                        sb.Append(xNullFunctions.sNull(row("Name"), 0, True))
+                        sb.Append(System.Net.WebUtility.HtmlEncode(xNullFunctions.sNull(row("Name"), 0, True)))
                         sb.AppendLine("</td>")
                         ' These two cells are left empty under contact_fincen_id and
                         ' contact_reference_id, so every row keeps six cells.
