@@ -122,7 +122,7 @@ Public Class CaliberWebUsageReport
 				sb.Append("<tr><td><table width=""100%"" class=""bodyStyle"" cellspacing=""0"" cellpadding=""2"" border=""0"">")
 				Dim iColCount As Integer
 				' Used as the colspan of the two title rows below.
-				iColCount = 6
+				iColCount = 8
 				sb.Append("<thead>")
 				' The client name row comes first and the report title row second.
 				sb.Append("<tr><td class=""header"" colspan=""")
