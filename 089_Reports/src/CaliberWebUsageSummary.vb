@@ -40,8 +40,8 @@ Public Class CaliberWebUsageSummary
             Try
                 Dim sb = New StringBuilder
                 sb.Append("<!DOCTYPE html PUBLIC ""-//W3C//DTD XHTML 1.0 Transitional//EN"" ""http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd"">")
-                mHTML += "<html xmlns=""http://www.w3.org/1999/xhtml"">"
-                mHTML += "<head><title>" & ReportTitle & "</title><script language=""javascript"" type=""text/javascript""> function fPrint(){ document.all.lPrint.style.visibility = ""hidden""; document.all.lClose.style.visibility = ""hidden""; window.print(); document.all.lPrint.style.visibility = ""visible""; document.all.lClose.style.visibility = ""visible"";}"
+                sb.Append("<html xmlns=""http://www.w3.org/1999/xhtml"">")
+                sb.Append("<head><title>" & ReportTitle & "</title><script language=""javascript"" type=""text/javascript""> function fPrint(){ document.all.lPrint.style.visibility = ""hidden""; document.all.lClose.style.visibility = ""hidden""; window.print(); document.all.lPrint.style.visibility = ""visible""; document.all.lClose.style.visibility = ""visible"";}</script>")
                 sb.Append(vbCrLf)
                 sb.Append("<style type=""text/css"">")
                 sb.Append("table.bodyStyle {")
