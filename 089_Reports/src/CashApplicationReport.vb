@@ -435,7 +435,7 @@ Public Class CashApplicationReport
                                 ' on the PaymentData row, so it shows up in the summary with
                                 ' the same sign as printed.
                                 Dim at As AccountTotals = GetAccountTotalObj(xNullFunctions.iNull(ddr("IncomeAccountID")), xNullFunctions.sNull(ddr("IncomeAccountName")), xNullFunctions.sNull(ddr("IncomeAccountNumber")))
-                                If xNullFunctions.bNull(ndr("IsBankLink")) Then
+                                If xNullFunctions.bNull(ddr("IsBankLink")) Then
                                     at.PaymentTotal += lastPayTotal * -1
                                 Else
                                     at.CreditTotal += lastPayTotal * -1
@@ -542,8 +542,8 @@ Public Class CashApplicationReport
                 'last account;
                 If lastID > 0 Then
                     ' The change check above never fires after the last row, so the last
-                    ' payment's remainder is handled here. The rules are the same, and here
-                    ' the amount goes in the Payment or Credit column by IsBankLink.
+                    ' payment's remainder is handled here. The rules are the same, and the
+                    ' amount goes in the Applied Amount column.
                     Dim drvs As DataRow() = mDS.Tables("PaymentData").Select("USED IS NULL AND PaymentID = " & xNullFunctions.iNull(lastID, 1))
                     Dim drr As DataRow
                     For Each drr In drvs
@@ -556,13 +556,13 @@ Public Class CashApplicationReport
                             body.Append("<td>&nbsp;</td>")
                             body.Append("<td>&nbsp;</td>")
                             body.Append("<td>&nbsp;</td>")
+                            body.Append("<td>&nbsp;</td>")
                             body.Append("<td align=""left"">")
                             body.Append(xNullFunctions.sNull(drr("IncomeAccountNumber")))
                             body.Append(" - ")
                             body.Append(xNullFunctions.sNull(drr("IncomeAccountName")))
                             body.Append("</td>")
                             If xNullFunctions.bNull(drr("IsBankLink")) Then
-                                body.Append("<td>&nbsp;</td>")
                                 body.Append("<td>")
                                 body.Append(FormatCurrency(xNullFunctions.decNull(lastPayTotal * -1), 2))
                                 body.Append("</td>")
@@ -570,7 +570,6 @@ Public Class CashApplicationReport
                                 body.Append("<td>")
                                 body.Append(FormatCurrency(xNullFunctions.decNull(lastPayTotal * -1), 2))
                                 body.Append("</td>")
-                                body.Append("<td>&nbsp;</td>")
                             End If
                             body.Append("<td align=""center"">")
                             body.Append(CDate(xNullFunctions.dNull(drr("PaymentPostingDate"))).ToShortDateString())
