@@ -396,7 +396,7 @@ Public Class CashApplicationReportCC
                                         msbHTML.Append("</tr>")
 
                                         Dim mAcct As AccountTotals = GetAccountTotalObj(xNullFunctions.iNull(dataRowView.Item("IncomeAccountID")), xNullFunctions.sNull(dataRowView.Item("IncomeAccountName")), xNullFunctions.sNull(dataRowView.Item("IncomeAccountNumber")))
-                                        If xNullFunctions.bNull(paymentRow.Item("IsBankLink")) Then
+                                        If xNullFunctions.bNull(dataRowView.Item("IsBankLink")) Then
                                             mAcct.PaymentTotal += (decPaymentTotal * -1)
                                         Else
                                             mAcct.CreditTotal += (decPaymentTotal * -1)
@@ -533,6 +533,7 @@ Public Class CashApplicationReportCC
 
                                     msbHTML.Append("<td>&nbsp;</td>")
                                     msbHTML.Append("<td>&nbsp;</td>")
+                                    msbHTML.Append("<td>&nbsp;</td>")
 
                                     msbHTML.Append("<td align=""left"">")
                                     msbHTML.Append(System.Net.WebUtility.HtmlEncode(xNullFunctions.sNull(noAppliedAmtRow.Item("IncomeAccountNumber"))))
@@ -541,8 +542,6 @@ Public Class CashApplicationReportCC
                                     msbHTML.Append("</td>")
 
                                     If xNullFunctions.bNull(noAppliedAmtRow.Item("IsBankLink")) Then
-                                        msbHTML.Append("<td>&nbsp;</td>")
-
                                         msbHTML.Append("<td>")
                                         msbHTML.Append(FormatCurrency(xNullFunctions.decNull(decPaymentTotal * -1), 2))
                                         msbHTML.Append("</td>")
@@ -551,8 +550,6 @@ Public Class CashApplicationReportCC
                                         msbHTML.Append("<td>")
                                         msbHTML.Append(FormatCurrency(xNullFunctions.decNull(decPaymentTotal * -1), 2))
                                         msbHTML.Append("</td>")
-
-                                        msbHTML.Append("<td>&nbsp;</td>")
                                     End If
 
                                     msbHTML.Append("<td align=""center"">")
