@@ -180,9 +180,9 @@ Public Class CashFlowReportByMonth
         LoggingService.MethodTimeLogger.Enter(logMethod, "Shared.Report Execution", True)
         Dim swTimer As Stopwatch = Stopwatch.StartNew()
         Try
-            ' Markup is built only when no user report definition was given. With a definition
-            ' set, mHTML is left untouched and False is returned.
-            If mURD Is Nothing Then
+            ' Markup is built whether or not a user report definition was given. The definition
+            ' does not change the layout.
+            If True Then
 
                 Try
                     Dim sbHtml As New Text.StringBuilder("<!DOCTYPE html PUBLIC ""-//W3C//DTD XHTML 1.0 Transitional//EN"" ""http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd"">")
