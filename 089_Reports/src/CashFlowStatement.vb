@@ -152,8 +152,9 @@ Public Class CashFlowStatement
         LoggingService.MethodTimeLogger.Enter(MethodBase.GetCurrentMethod(), "Shared.Report Execution", True)
         Dim sw = Stopwatch.StartNew()
         Try
-            ' HTML is built only when no UserReportDefinition was given.
-            If mURD Is Nothing Then
+            ' HTML is built whether or not a UserReportDefinition was given; the definition does not
+            ' change the layout.
+            If True Then
 
                 Try
 
