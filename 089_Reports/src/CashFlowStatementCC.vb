@@ -38,8 +38,8 @@ Public Class CashFlowStatementCC
         mIncludeZero = bIncludeZero
     End Sub
     ''' <summary>
-    ''' This overload also keeps a UserReportDefinition. RunHTMLReport builds the page only when
-    ''' that definition is Nothing.
+    ''' This overload also keeps a UserReportDefinition. RunHTMLReport builds the same page with
+    ''' it.
     ''' </summary>
     Public Sub New(ByVal _cp As CaliberData.ConnectionParameters, ByVal iClientID As Integer, ByVal arAccountIDS As ArrayList, ByVal dStartDate As Date, ByVal dEndDate As Date, ByVal sReportName As String, ByVal sClientName As String, ByVal urd As UserReportDefinition, ByVal lCostCenterIDs As List(Of SharedObjects.ComboObj), ByVal bIncludeZero As Boolean)
         MyBase.New(_cp, AlmeVo.Enums.ReportTypes.CashFlowStatementCC)
@@ -145,7 +145,7 @@ Public Class CashFlowStatementCC
 
         Try
 
-            If mURD Is Nothing Then    'If No Report Given, Build one
+            If True Then
                 Try
 
 
