@@ -140,8 +140,7 @@ Public Class CashStatement
     End Function
     Private Sub ParseData()
         ' An exception anywhere in the loop ends parsing for this account and all later ones, and
-        ' it is not passed on. RunHTMLReport then reads whatever tables exist, and it fails on an
-        ' account whose CashRec table was never added.
+        ' it is passed on to the caller, which reports it as the failure message.
         Try
             For Each ind As IndividualAccount In mARIndvAccounts
                 Dim ds As DataSet = ind.ds
@@ -301,7 +300,7 @@ Public Class CashStatement
                 Loop
             Next
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
