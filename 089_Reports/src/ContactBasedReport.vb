@@ -110,7 +110,7 @@ Public Class ContactBasedReport
                         sOrderBy = "City"
                         Exit Select
                     Case UserReportDefinition.ColumnTypes.HomeownerLotCountry
-                        sOrderBy = "State"
+                        sOrderBy = "Country"
                         Exit Select
                     Case UserReportDefinition.ColumnTypes.HomeownerLotNumber
                         sOrderBy = ""
