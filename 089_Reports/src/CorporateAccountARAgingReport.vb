@@ -13,7 +13,7 @@ Public Class CorporateAccountARAgingReport
     Private mDS As DataSet
     Private mASOfDate As DateTime
     ''' <summary>
-    ''' These totals start at zero and are only ever added to during RunHTMLReport.
+    ''' These totals are reset to zero and then added to during each RunHTMLReport.
     ''' </summary>
     Private mTotalCount As Integer = 0
     Private mTotalSum As Decimal = 0
@@ -267,7 +267,8 @@ Public Class CorporateAccountARAgingReport
                     sb.Append("</td>")
 
                     sb.Append("</tr>")
-                    ' The Counts row is written only when ShowCounts is False.
+                    ' The Counts row is written only when ShowCounts is False. When it is True, the
+                    ' counts go into the column headings instead.
                     If Not ShowCounts Then
                         sb.Append("<tr>")
                         sb.Append("<td colspan=""3"" align=""right""><b>Counts:</b></td>")
@@ -292,12 +293,22 @@ Public Class CorporateAccountARAgingReport
                         sb.Append("</td>")
 
                         sb.Append("</tr>")
+                    Else
+                        sb.Replace("<span id=""sCur""></span>", "<span id=""sCur""> (" & tempRow("CurrentBalanceCount").ToString & ")</span>")
+                        sb.Replace("<span id=""s30""></span>", "<span id=""s30""> (" & tempRow("30DaysbalanceCount").ToString & ")</span>")
+                        sb.Replace("<span id=""s60""></span>", "<span id=""s60""> (" & tempRow("60DaysbalanceCount").ToString & ")</span>")
+                        sb.Replace("<span id=""s90""></span>", "<span id=""s90""> (" & tempRow("90DaysbalanceCount").ToString & ")</span>")
                     End If
                 Next
                 sb.Append("<tr><td>&nbsp;</td></tr>")
                 ' Each posting code's total is the sum of its four buckets. For example, 100 +
                 ' 50 + 0 + (-200) = -50 is not positive, so that code gets no row and adds
                 ' nothing to the running sums below.
+                mTotalSum = 0
+                mCurrSum = 0
+                m30Sum1 = 0
+                m60Sum = 0
+                m90Sum = 0
                 For Each tempRow As DataRow In mDS.Tables("total2").Rows
                     Dim _total As Decimal = tempRow("CurrentBalance") + tempRow("30DaysPC") + tempRow("60DaysPC") + tempRow("90DaysPC")
                     If _total > 0 Then
@@ -405,11 +416,11 @@ Public Class CorporateAccountARAgingReport
                 ' calendar date.
                 mASOfDate = New Date(mASOfDate.Year, mASOfDate.Month, mASOfDate.Day, 23, 59, 59)
                 mDS = New DataSet
-                ' The date is placed in the SQL text using the default Date-to-String
-                ' conversion. The client and user ids go in as numbers, with RefID defaulting
+                ' The date is placed in the SQL text in an invariant ISO 8601 format. The
+                ' client and user ids go in as numbers, with RefID defaulting
                 ' to 1 when it is null.
                 sSQL = "EXEC [dbo].[CorporateAccountARAgingReport] " & xNullFunctions.iNull(ClientID) & ", " _
-                  & xNullFunctions.iNull(Globals.gUsr.RefID, 1) & ", '" & mASOfDate & "'"
+                  & xNullFunctions.iNull(Globals.gUsr.RefID, 1) & ", '" & mASOfDate.ToString("yyyy-MM-dd'T'HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
                 ' DataAdapter-style filling names the result sets "total", "total1" and
                 ' "total2" in the order they come back. RunHTMLReport reads all three by those
                 ' names, so the procedure must return the client rows, the overall totals and
