@@ -3,7 +3,7 @@ Public Class CurrencyHelper
 
         If useCondensedCurrencyFormatting Then
             'Do custom formatting
-            Dim formattedValue As String = value.ToString("0,0")
+            Dim formattedValue As String = value.ToString("#,0")
             If value < 0 Then
                 ' Negatives become "(1,235)".
                 formattedValue = "(" & formattedValue.Replace("-", "") & ")"
