@@ -104,7 +104,7 @@ Public Class DG1099Report
                     ' the header and the cells aligned.
                     If Not col.HeaderText = "" Then
                         If TypeOf (col) Is DataGridViewTextBoxColumn Then
-                            If col.HeaderText.Trim().ToLower = "amount" Then
+                            If col.HeaderText.Trim().ToLower = "1099 amount" Then
 
                                 str.Append("<th align=""right"">")
                                 str.Append(col.HeaderText)
@@ -148,9 +148,9 @@ Public Class DG1099Report
                             str.Append("<tr><td>&nbsp;</td></tr>")
                             ' The label spans three cells so that the count and total sit in
                             ' the fourth column.
-                            str.Append("<tr><td colspan=""3"" align=""right"">" & homeownerName & " Item Count:</td>")
+                            str.Append("<tr><td colspan=""3"" align=""right"">" & System.Net.WebUtility.HtmlEncode(homeownerName) & " Item Count:</td>")
                             str.Append("<td align=""right"">" & homeownerCount.ToString & "</td></tr>")
-                            str.Append("<tr><td colspan=""3"" align=""right"">" & homeownerName & " Total:</td>")
+                            str.Append("<tr><td colspan=""3"" align=""right"">" & System.Net.WebUtility.HtmlEncode(homeownerName) & " Total:</td>")
                             str.Append("<td align=""right"">" & FormatCurrency(homeownerTotal, 2) & "</td></tr>")
                             str.Append("<tr><td>&nbsp;</td></tr>")
                             str.Append("<tr><td>&nbsp;</td></tr>")
@@ -183,7 +183,7 @@ Public Class DG1099Report
                                     str.Append("<td align=""left"">")
                                     ' Spaces become &nbsp; so text cells do not wrap when
                                     ' printed. A cell value of Nothing throws here.
-                                    str.Append(r.Cells(mDG.Columns.IndexOf(col)).Value.ToString.Replace(" ", "&nbsp;"))
+                                    str.Append(System.Net.WebUtility.HtmlEncode(r.Cells(mDG.Columns.IndexOf(col)).Value.ToString).Replace(" ", "&nbsp;"))
                                     str.Append("</td>")
                                 End If
                             ElseIf TypeOf (col) Is DataGridViewCheckBoxColumn Then
@@ -206,9 +206,9 @@ Public Class DG1099Report
                 If homeownerName <> "" Then
 
                     str.Append("<tr><td>&nbsp;</td></tr>")
-                    str.Append("<tr><td colspan=""3"" align=""right"">" & homeownerName & " Item Count:</td>")
+                    str.Append("<tr><td colspan=""3"" align=""right"">" & System.Net.WebUtility.HtmlEncode(homeownerName) & " Item Count:</td>")
                     str.Append("<td align=""right"">" & homeownerCount.ToString & "</td></tr>")
-                    str.Append("<tr><td colspan=""3"" align=""right"">" & homeownerName & " Total:</td>")
+                    str.Append("<tr><td colspan=""3"" align=""right"">" & System.Net.WebUtility.HtmlEncode(homeownerName) & " Total:</td>")
                     str.Append("<td align=""right"">" & FormatCurrency(homeownerTotal, 2) & "</td></tr>")
                     str.Append("<tr><td>&nbsp;</td></tr>")
                     str.Append("<tr><td>&nbsp;</td></tr>")
