@@ -33,6 +33,10 @@ Public Class DXGridViewReport
         End Get
     End Property
 
+    Private Shared Function HtmlText(ByVal value As Object) As String
+        Return Convert.ToString(value).Replace("&", "&amp;").Replace("<", "&lt;").Replace(">", "&gt;").Replace("""", "&quot;")
+    End Function
+
     ''' <summary>
     ''' Builds the whole report into mHTML. Errors while building are returned through erMsg with
     ''' False. The outer handler only sees exceptions raised outside that block, logs them and
@@ -61,7 +65,7 @@ Public Class DXGridViewReport
 
                 sReturn.Append("<html xmlns=""http://www.w3.org/1999/xhtml"">")
                 sReturn.Append("<head><title>")
-                sReturn.Append(ReportTitle)
+                sReturn.Append(HtmlText(ReportTitle))
                 sReturn.Append("</title>")
 
                 sReturn.Append("<script language=""javascript"" type=""text/javascript""> ")
@@ -155,10 +159,10 @@ Public Class DXGridViewReport
                 sReturn.Append("<tr><td class=""header"" colspan=""")
                 sReturn.Append(iLastcolspan.ToString)
                 sReturn.Append(""">")
-                sReturn.Append(ReportTitle)
+                sReturn.Append(HtmlText(ReportTitle))
                 sReturn.Append("</td></tr>")
 
-                sReturn.Append(IIf(ReportSubTitle = "", "", "<tr><td class=""header"" colspan=""" & iLastcolspan.ToString & """>" & ReportSubTitle & "</td></tr>"))
+                sReturn.Append(IIf(ReportSubTitle = "", "", "<tr><td class=""header"" colspan=""" & iLastcolspan.ToString & """>" & HtmlText(ReportSubTitle) & "</td></tr>"))
 
                 sReturn.Append("<tr><td class=""header"" colspan=""")
                 sReturn.Append(iLastcolspan.ToString)
@@ -242,9 +246,9 @@ Public Class DXGridViewReport
                                     End If
                                 ElseIf dc.FieldName.Trim.ToLower = "amount" Then
                                     sReturn.Append("<td align=""right"">")
-                                    ' Append(Object) writes the value's ToString. A Nothing value
+                                    ' The value's text is written escaped. A Nothing value
                                     ' appends nothing, leaving an empty cell.
-                                    sReturn.Append(mDG.GetRowCellValue(irow, dc))
+                                    sReturn.Append(HtmlText(mDG.GetRowCellValue(irow, dc)))
                                     sReturn.Append("</td>")
                                     sReturn.Append(vbCrLf)
                                     ' The total adds every row's amount through decNull,
@@ -259,7 +263,7 @@ Public Class DXGridViewReport
                                     sReturn.Append(vbCrLf)
                                 Else
                                     sReturn.Append("<td align=""left"">")
-                                    sReturn.Append(mDG.GetRowCellValue(irow, dc))
+                                    sReturn.Append(HtmlText(mDG.GetRowCellValue(irow, dc)))
                                     sReturn.Append("</td>")
                                     sReturn.Append(vbCrLf)
                                 End If
