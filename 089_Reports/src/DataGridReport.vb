@@ -279,10 +279,10 @@ Partial Public Class DataGridReport
                             sb.AppendFormat("<th align=""left"">&nbsp;</th>{0}", vbCrLf)
                         Else
                             ' A visible column with no header text and no spacer name is left out
-                            ' of the page, so its share is taken back. The title rows above were
-                            ' already written with the earlier count; only the data-row check sees
-                            ' the reduced one.
-                            content_ColumnCount = content_ColumnCount - IIf(MyBase.MinimumColumnSpacing > 0, 2, 1)
+                            ' of the page, so its share is taken back here unless the DataGridView
+                            ' count above already left it out. The title rows above were already
+                            ' written with the earlier count.
+                            If mFormsDG Is Nothing Then content_ColumnCount = content_ColumnCount - IIf(MyBase.MinimumColumnSpacing > 0, 2, 1)
                         End If
                     End If
                 Next
@@ -345,12 +345,9 @@ Partial Public Class DataGridReport
                     End If
 
                     If rowIsVisible Then
-                        ' The row tag and indent cell are written only when more than one content
-                        ' column is counted.
-                        If content_ColumnCount > 1 Then
-                            sb.Append("<tr>")
-                            sb.Append("<td>&nbsp;</td>")  ' indent column
-                        End If
+                        ' The row tag and indent cell match the indent cell of the header row.
+                        sb.Append("<tr>")
+                        sb.Append("<td>&nbsp;</td>")  ' indent column
                         Dim actualColumnIndex As Integer
 
                         For cols As Integer = 0 To al.Count - 1
@@ -406,9 +403,9 @@ Partial Public Class DataGridReport
                             End If
 
                             If isVisible = True Then
-                                If firstTotalsColumn < 0 Then
-                                    ' This counts every visible column, including blank-header
-                                    ' ones, up to and including the first amount column. Counting
+                                If firstTotalsColumn < 0 AndAlso (hText <> "" OrElse isSpacer) Then
+                                    ' This counts every visible column that writes a cell, up to
+                                    ' and including the first amount column. Counting
                                     ' stops once firstTotalsColumn is set in the first row that
                                     ' has one.
                                     colsForTotal += IIf(MyBase.MinimumColumnSpacing > 0, 2, 1)
