@@ -676,7 +676,7 @@ Public Class DataGridReportGrouped
                     dc.Tag = col.DataType
                     ' The group column is hidden because its value is printed in each group
                     ' heading.
-                    If col.ColumnName = mGroupByColName Then dc.Visible = False
+                    If col.ColumnName = mGroupByColName.Substring(mGroupByColName.LastIndexOf(".") + 1).Trim.TrimEnd(":"c, ControlChars.NullChar) Then dc.Visible = False
                     If col.ColumnName = "Insurance" And mStoredProcName = "LoadVendorReportData" And Not bShowInsurance Then dc.Visible = False
                     dtGrid.Columns.Add(dc)
                     iColCount += 1
