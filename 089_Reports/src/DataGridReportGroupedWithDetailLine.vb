@@ -259,7 +259,7 @@ Public Class DataGridReportGroupedWithDetailLine
                     If mGroupByColName = "" And iTotal = 0 Then
                         DGSB.Append("<tr>")
                         For Each Col As DataGridViewColumn In iCols
-                            If Col.HeaderText <> "" And Col.Visible = True Then
+                            If Col.HeaderText <> "" And Col.Visible = True And Col.Index >= StartingColumn And (Col.HeaderText <> mDetailColumn Or Col.HeaderText.Trim.ToLower = "amount" Or Not TypeOf Col Is DataGridViewTextBoxColumn) Then
                                 If TypeOf Col Is DataGridViewTextBoxColumn Then
                                     ' The match on "amount" is trimmed and case-insensitive; such
                                     ' columns are right-aligned and summed.
@@ -347,7 +347,7 @@ Public Class DataGridReportGroupedWithDetailLine
                                         DGSB.Append("</th>")
                                     End If
                                 Else
-                                    iTmp -= 1
+                                    If LastGroup = "xXxXx" Then iTmp -= 1
                                 End If
                             Next
                             DGSB.Append("</tr>")
@@ -377,7 +377,7 @@ Public Class DataGridReportGroupedWithDetailLine
                                     DGSB.Append("</td>")
                                     ' Every column headed "amount" adds into the one total, but
                                     ' only the first one's position is used for the total cell.
-                                    dSubtotal += row.Cells(Summary.Columns.IndexOf(Col)).Value
+                                    If Convert.ToString(row.Cells(Summary.Columns.IndexOf(Col)).Value) <> "" Then dSubtotal += row.Cells(Summary.Columns.IndexOf(Col)).Value
 
                                     'We only care about the first amount column found
                                     If iSubtoatlCol < 0 Then iSubtoatlCol = Summary.Columns.IndexOf(Col)
