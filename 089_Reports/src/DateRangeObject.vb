@@ -25,8 +25,8 @@ Public Class DateRangeObject
 
     Public ReadOnly Property DateRangeString As String
         Get
-            ' Only the start day is checked, so 1 Jan to 15 Mar is labelled "Jan" plus the year.
-            If mStartDate.Day = 1 Then
+            ' Only a range covering exactly one whole month is labelled with the month and year.
+            If mStartDate.Day = 1 AndAlso mEndDate.Year = mStartDate.Year AndAlso mEndDate.Month = mStartDate.Month AndAlso mEndDate.Day = DateTime.DaysInMonth(mEndDate.Year, mEndDate.Month) Then
                 Select Case mStartDate.Month
                     Case 1
                         Return "Jan " & mStartDate.Year
