@@ -137,7 +137,7 @@ Public Class DelinquencyPostReport
                         If clientID > 0 Then
                             str.Append("</table></td></tr>")
                             str.Append(Chr(13) & Chr(10))
-                            mHTML += "<p class=""break"">&nbsp;</p>"
+                            str.Append("<tr><td><p class=""break"">&nbsp;</p></td></tr>")
                         End If
                         str.Append("<tr><td><table class=""bodyStyle"" width=""100%"" cellspacing=""0"">")
                         str.Append(Chr(13) & Chr(10))
