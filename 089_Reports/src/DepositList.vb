@@ -36,6 +36,9 @@ Public Class DepositList
         ClientID = iClientID
         ReportTitle = sReportname
         ClientName = sClientName
+        mStartDate = sStartDate
+        mEndDate = dEndDate
+        mURD = udr
     End Sub
 
     Public Overrides ReadOnly Property ReportName() As String
