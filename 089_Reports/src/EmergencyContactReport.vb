@@ -187,7 +187,7 @@ Public Class EmergencyContactReport
             sb.Append("<tr><td>&nbsp;</td></tr>")
             ' Closes the inner table and then the outer row and cell in reverse order of opening.
             ' Reordering these lines breaks the layout.
-            sb.Append("</td></tr></table>")
+            sb.Append("</table></td></tr>")
             sb.Append("</table>")
             sb.Append(vbCrLf)
             sb.Append("</body></html>")
