@@ -185,7 +185,7 @@ Public Class ExceptionReport
 					sb.Append("<tr><td><table width=""100%"" class=""bodyStyle"" cellspacing=""0"" cellpadding=""0"" border=""0"">")
 
 					' Column span for the client, title, date and spacer header rows.
-					Dim iColumns As Integer = 9
+					Dim iColumns As Integer = 10
 
 					sb.Append("<thead>")
 					sb.Append("<tr><td class=""header"" colspan=""" & iColumns.ToString & """>")
