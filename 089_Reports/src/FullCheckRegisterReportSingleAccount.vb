@@ -462,7 +462,7 @@ Public Class FullCheckRegisterReportSingleAccount
                             sb.Append("</tr>")
                             sb.Append(ControlChars.NewLine)
                         Next
-                        sb.Append("<tr><td>&nbsp;</td><tr>")
+                        sb.Append("<tr><td>&nbsp;</td></tr>")
                         sb.Append(ControlChars.NewLine)
                     End If
                 Next
