@@ -408,7 +408,7 @@ Public Class GLReport
                         If bShowAccount = True Then
                             For Each dr As DataRow In aRows
                                 sTemp.Append("<tr><td colspan=""")
-                                sTemp.Append(CStr(mURD.URDColumns1.Count - 1))
+                                sTemp.Append(mURD.VisibleColumnCount)
                                 sTemp.AppendLine(""">" _
                                 & "<table width=""100%"" class=""bodyStyle"" cellspacing=""0""cellpadding-left=""4"" border=""0"">")
                                 sTemp.AppendLine("<tr>")
@@ -455,7 +455,7 @@ Public Class GLReport
                                     sTemp.Append("<th class=""")
                                     sTemp.Append(ColumnType.ToString)
                                     sTemp.Append(""">")
-                                    sTemp.Append(col.DisplayName)
+                                    sTemp.Append(If(col.ColumnType = UserReportDefinition.ColumnTypes.Blank, col.DisplayName, HtmlText(col.DisplayName)))
                                     sTemp.AppendLine("</th>")
                                 End If
                             Next
@@ -652,7 +652,7 @@ Public Class GLReport
                                         sTemp.Append(""">")
                                         sTemp.Append(FormatCurrency(dEndingBalance, 2))
                                         sTemp.AppendLine("</td>")
-                                    ElseIf col.ColumnType = UserReportDefinition.ColumnTypes.GLBalance Then
+                                    ElseIf col.ColumnType = UserReportDefinition.ColumnTypes.Blank Then
                                         sTemp.Append("<td  class=""total")
                                         sTemp.Append(ColumnType.ToString)
                                         sTemp.AppendLine(""">&nbsp;</td>")
@@ -691,6 +691,7 @@ Public Class GLReport
                             Next
                             sTemp.AppendLine("</tr>")
                             sTemp.AppendLine("<tr>")
+                            ColumnType = UserReportDefinition.ColumnTypes.Blank
                             For Each col As UserReportDefinition.URDCol In mURD.URDColumns1
                                 If col.Include Then
                                     If col.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then ColumnType = col.ColumnType
