@@ -967,6 +967,7 @@ Public Class GLReportByCC
                             For i As Integer = 0 To ccArray.Count - 1
                                 Dim ithcc As ComboObj = ccArray.Item(i)
                                 Dim iCostCenterID As Integer = ithcc.ID
+                                bMarkREObalance = False
                                 ' Before each pair is selected, the previous pair's rows are
                                 ' deleted from GLE and the deletions are committed. The table
                                 ' shrinks as the report proceeds, and when the method ends only
@@ -1147,11 +1148,10 @@ Public Class GLReportByCC
                                         End If
 
 
-                                        ' The operating retained-earnings amount is added only to
-                                        ' the first cost center printed for that account in each
-                                        ' pass of the While loop, because bMarkREObalance is
-                                        ' declared per pass. The reserve amount is added for every
-                                        ' cost center.
+                                        ' The operating retained-earnings amount is added once for
+                                        ' each cost center printed for that account, because
+                                        ' bMarkREObalance is reset for every pair. The reserve
+                                        ' amount is added for every cost center.
                                         If Me.mZeroBalances And iAcc = mREOperatingGLAccountID And Not bMarkREObalance Then
                                             dBegBal += mCalculatedOperatingREAmount2
                                             bMarkREObalance = True
