@@ -613,9 +613,9 @@ Public Class GLReportRefined
                                         ElseIf urdc.ColumnType = UserReportDefinition.ColumnTypes.Blank Then
                                             If Not bBeginningBalanceColumnSpanPrinted Then
                                                 sb.Append("<td class=""")
+                                                sb.Append(dc.ToString)
+                                                sb.AppendLine(""">&nbsp;</td>")
                                             End If
-                                            sb.Append(dc.ToString)
-                                            sb.AppendLine(""">&nbsp;</td>")
                                         Else
                                             ' Columns before the posting date get an empty cell;
                                             ' those after it are already covered by the span, so
