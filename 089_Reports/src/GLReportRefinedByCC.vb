@@ -307,7 +307,7 @@ Public Class GLReportRefinedByCC
                             If mReserveREGLAccountID > 0 Then
                                 dr("colReserveREAmountCC") = decNull(ReserveREDRs(0)("Amount"), 0, True, Nothing)
                             Else
-                                dr("colOperatingREAmountCC") += decNull(ReserveREDRs(0)("Amount"), 0, True, Nothing)
+                                dr("colOperatingREAmountCC") = decNull(dr("colOperatingREAmountCC"), 0, True, Nothing) + decNull(ReserveREDRs(0)("Amount"), 0, True, Nothing)
                             End If
 
                         End If
