@@ -79,7 +79,6 @@ Partial Public Module Globals
         cbo.Items.Add("balthazar")
         cbo.Items.Add("bart")
         cbo.Items.Add("bimini")
-        cbo.Items.Add("comic sans ms")
         cbo.Items.Add("book antiqua")
         cbo.Items.Add("bookman old style")
         cbo.Items.Add("braggadocio")
@@ -330,14 +329,14 @@ Partial Public Module Globals
     ''' Fills a DJDataGridView with the visible reports in display order, and can run on a
     ''' BackgroundWorker thread. All grid access goes through the _THREADSAFE helpers, which marshal
     ''' to the UI thread through frm. A pending cancellation returns early and leaves the grid
-    ''' partly filled. Any exception is swallowed, and the grid keeps whatever was loaded so far.
+    ''' partly filled. Any exception is shown in a message, and the grid keeps whatever was loaded so far.
     ''' </summary>
     Public Sub LoadReportsDataGrid(ByRef frm As Object, ByRef bwLoad As BackgroundWorker, ByRef dgMain As DJDataGridView, ByVal UseCaliberWeb2 As Boolean, ByVal CustomerID As String, ByVal iClientID As Integer, ByVal bcorp As Boolean)
         Try
             ' Runs the queries below on a separate Data instance built from the shared one's
             ' connection settings. Reading DT here also creates the shared instance when needed,
             ' which sets gCaliberExpress before LoadReportListShallow reads it.
-            Dim ldt As New CaliberData.Data(DT.ConnectionString, DT.URL, DT.ConnectionType)
+            Using ldt As New CaliberData.Data(DT.ConnectionString, DT.URL, DT.ConnectionType)
             Dim strError As String = ""
             Dim ds As New DataSet
             Dim arReports As New ArrayList
@@ -472,8 +471,9 @@ Partial Public Module Globals
             If dgMain.AllRows.Count Then
                 SelectDJDGRow_THREADSAFE(dgMain, dgMain.AllRows(0))
             End If
+            End Using
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
         End Try
     End Sub
 
@@ -485,7 +485,7 @@ Partial Public Module Globals
     ''' </summary>
     Public Sub LoadReportsDataGrid(ByRef frm As Object, ByRef bwLoad As BackgroundWorker, ByRef dgMain As DataGridView, ByVal UseCaliberWeb2 As Boolean, ByVal CustomerID As String, ByVal iClientID As Integer, ByVal bReportGroups As Boolean, ByVal bcorp As Boolean)
         Try
-            Dim ldt As New CaliberData.Data(DT.ConnectionString, DT.URL, DT.ConnectionType)
+            Using ldt As New CaliberData.Data(DT.ConnectionString, DT.URL, DT.ConnectionType)
             Dim strError As String = ""
             Dim ds As New DataSet
             Dim arReports As New ArrayList
@@ -616,8 +616,9 @@ Partial Public Module Globals
             If dgMain.Rows.Count Then
                 SelectDGRow_THREADSAFE(dgMain, dgMain.Rows(0))
             End If
+            End Using
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, AlmeVo.Globals.gBrandName)
         End Try
     End Sub
 
