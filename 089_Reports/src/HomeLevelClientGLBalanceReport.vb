@@ -173,7 +173,7 @@ Public Class HomeLevelClientGLBalanceReport
                 sb.Append("<td>&nbsp;</td>")
                 sb.Append(vbCrLf)
                 sb.Append("<td>")
-                sb.Append(AlmeVo.xNullFunctions.sNull(drr.Item("ClientName")))
+                sb.Append(System.Net.WebUtility.HtmlEncode(AlmeVo.xNullFunctions.sNull(drr.Item("ClientName"))))
                 sb.Append("</td>")
                 sb.Append(vbCrLf)
                 sb.Append("<td align=""right"">")
