@@ -523,7 +523,7 @@ Public Class HomeownerActivityReport
                sb.Append("</thead>")
                sb.Append(vbNewLine)
                'add the rows
-               mDS.Tables(0).Columns.Add("Adj")
+               mDS.Tables(0).Columns.Add("Adj", GetType(Decimal))
                For Each adjRow As DataRow In mDS.Tables(0).Rows()
                   adjRow.Item("Adj") = xNullFunctions.decNull(adjRow.Item("PaymentAdjustments"), 0, True, Nothing) - xNullFunctions.decNull(adjRow.Item("ChargeAdjustments"), 0, True, Nothing)
                Next
