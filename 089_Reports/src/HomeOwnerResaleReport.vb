@@ -228,7 +228,7 @@ Public Class HomeOwnerResaleReport
                     Case UserReportDefinition.ColumnTypes.HomeownerLotCity
                         sSort = "City"
                     Case UserReportDefinition.ColumnTypes.HomeownerLotCountry
-                        sSort = "State"
+                        sSort = "Country"
                     Case UserReportDefinition.ColumnTypes.HomeownerLotNumber
                         blotnumSort = True
                         sSort = ""
@@ -686,10 +686,10 @@ Public Class HomeOwnerResaleReport
                         End If
 
                     Case Enums.CustomFieldTypes.OptionList
-                        Dim dvalue1 As Date = xNullFunctions.dNull(x(mSortName), 0, True)
-                        Dim dvalue2 As Date = xNullFunctions.dNull(y(mSortName), 0, True)
+                        Dim svalue1 As String = xNullFunctions.sNull(x(mSortName), 0, True)
+                        Dim svalue2 As String = xNullFunctions.sNull(y(mSortName), 0, True)
 
-                        iReturn = Date.Compare(dvalue1, dvalue2)
+                        iReturn = String.Compare(svalue1, svalue2)
 
                 End Select
 
