@@ -35,9 +35,9 @@ Public Class HomeownerActivityReportBasicCC
 		mEndDate = dEndDate
 		mTAcctIDS = arTAcctIDS
 		mCostCenterID = iCostCenterID
-		' The name is set to the ID's text before CheckCostCenterName, so that method's
-		' database lookup does not run here. A cost center of 0 still becomes "NONE".
-		mCostCenterName = CStr(iCostCenterID)
+		' The passed name is set before CheckCostCenterName, so that method's database
+		' lookup runs only when it is empty. A cost center of 0 still becomes "NONE".
+		mCostCenterName = sCostCenterName
 		CheckCostCenterName()
 		ClientName = sClientID
 		ReportTitle = urd.ReportName
@@ -168,7 +168,7 @@ Public Class HomeownerActivityReportBasicCC
 			End Try
 
 			' Rendering runs outside the inner handler. Its own errors are handled inside
-			' RunHTMLReport and do not turn this result into False.
+			' RunHTMLReport and come back as a False result.
 			Return RunHTMLReport(erMsg)
 		Catch exLog As Exception
 			LoggingServiceNs.MethodTimeLogger.Fault(GetType(HomeownerActivityReportBasicCC).GetMethod("RunReport", New Type() {GetType(String).MakeByRefType()}), exLog)
@@ -522,7 +522,7 @@ Public Class HomeownerActivityReportBasicCC
 					sb.Append(vbNewLine)
 
 					'Add Data.
-					mDS.Tables(0).Columns.Add("Adj")
+					mDS.Tables(0).Columns.Add("Adj", GetType(Decimal))
 					For Each drCurrent As DataRow In mDS.Tables(0).Rows
 						drCurrent("Adj") = decNull(drCurrent("PaymentAdjustments"), 0, True, Nothing) - decNull(drCurrent("ChargeAdjustments"), 0, True, Nothing)
 					Next
@@ -603,7 +603,7 @@ Public Class HomeownerActivityReportBasicCC
 								strData = colGUI.GetColumnValue(drCurrent, mURD.PriorOwnerField, UserReportDefinition.ColumnTypes.Blank)
 								' A Nothing value is treated the same as an empty one and gets
 								' a placeholder, so every column still gets a visible cell.
-								If strData Is Nothing Then strData = "&nbsp;"
+								If strData Is Nothing Then strData = ""
 								If strData = "" Then
 									strData = "&nbsp;" ' because the renderer will get rid of the cell for blank data
 								Else
@@ -719,9 +719,10 @@ Public Class HomeownerActivityReportBasicCC
 				End If
 
 			Catch ex As Exception
-				' Rendering errors are reported only through erMsg, as the full exception
-				' text. The method still returns True.
+				' Rendering errors are reported through erMsg, as the full exception
+				' text, and the method returns False.
 				erMsg = ex.ToString
+				Return False
 			End Try
 			Return True
 		Catch exLog As Exception
