@@ -71,7 +71,9 @@ Public Class HomeownerActivityReportDetail
 				If mTAcctIDS Is Nothing = True Then
 					mTAcctIDS = New ArrayList
 					sql = "EXEC LoadClientTransactionAccounts " & iNull(ClientID, 1)
-					DT.SelectFill(sql, "TempTA", mDS, erMsg)
+					If DT.SelectFill(sql, "TempTA", mDS, erMsg) = False Then
+						Return False
+					End If
 					Dim r As DataRow
 					For Each r In mDS.Tables("TempTA").Rows
 						' An account ID can appear in more than one loaded row, and each ID is
@@ -570,10 +572,10 @@ Public Class HomeownerActivityReportDetail
                     sb.Append(ControlChars.NewLine)
 
                     'add Adj column to datatable
-                    mDS.Tables(0).Columns.Add("Adj")
-                    ' Columns.Add with only a name creates a String column, so Adj holds the
-                    ' difference as text. It is read back with decNull for the total. For example,
-                    ' payment adjustments of 25 and charge adjustments of 10 give "15".
+                    mDS.Tables(0).Columns.Add("Adj", GetType(Decimal))
+                    ' Adj is a Decimal column holding the difference, so it sorts numerically.
+                    ' It is read back with decNull for the total. For example, payment
+                    ' adjustments of 25 and charge adjustments of 10 give 15.
                     For Each dr As DataRow In mDS.Tables(0).Rows
                         dr("Adj") = decNull(dr("PaymentAdjustments")) - decNull(dr("ChargeAdjustments"))
                     Next
@@ -631,12 +633,12 @@ Public Class HomeownerActivityReportDetail
 					'---------Loop to find last blank column
 					Dim firstColType = UserReportDefinition.ColumnTypes.HomeownerActivityOwner
 					' firstColType is the detail-row column that gets the posting date and
-					' description. Incrementer is declared inside the loop, so it restarts at 0 on
-					' every pass and the check below always passes. firstColType therefore ends as
-					' the type of the last included column that is not one of the five amount
-					' types. It keeps the Owner default only when no such column is included.
+					' description. Incrementer counts the included columns that are not one of the
+					' five amount types, so firstColType ends as the type of the second such
+					' column, or the first when only one is included. It keeps the Owner default
+					' only when no such column is included.
+					Dim Incrementer As Integer = 0
 					For Each col As UserReportDefinition.URDCol In mURD.URDColumns1
-						Dim Incrementer As Integer = 0
 
 						Select Case col.ColumnType
 							Case UserReportDefinition.ColumnTypes.HomeownerActivityAdj, UserReportDefinition.ColumnTypes.HomeownerActivityBalance,
@@ -717,6 +719,7 @@ Public Class HomeownerActivityReportDetail
 									Select Case iNull(drDet("Type"))
 										Case 0
 											For Each col As UserReportDefinition.URDCol In mURD.URDColumns1
+												If col.Include = False Then Continue For
 												If col.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
 													lastColType = col.ColumnType
 												End If
@@ -751,6 +754,7 @@ Public Class HomeownerActivityReportDetail
 											Next
 										Case 1
 											For Each col As UserReportDefinition.URDCol In mURD.URDColumns1
+												If col.Include = False Then Continue For
 												If col.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
 													lastColType = col.ColumnType
 												End If
@@ -780,6 +784,7 @@ Public Class HomeownerActivityReportDetail
 											Next
 										Case 2
 											For Each col As UserReportDefinition.URDCol In mURD.URDColumns1
+												If col.Include = False Then Continue For
 												If col.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
 													lastColType = col.ColumnType
 												End If
@@ -809,6 +814,7 @@ Public Class HomeownerActivityReportDetail
 											Next
 										Case 3
 											For Each col As UserReportDefinition.URDCol In mURD.URDColumns1
+												If col.Include = False Then Continue For
 												If col.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
 													lastColType = col.ColumnType
 												End If
@@ -845,7 +851,9 @@ Public Class HomeownerActivityReportDetail
 
 					Next
 					lastColType = UserReportDefinition.ColumnTypes.Blank
+					sb.Append("<tr>")
 					For Each col As UserReportDefinition.URDCol In mURD.URDColumns1
+						If col.Include = False Then Continue For
 						If col.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
 							lastColType = col.ColumnType
 						End If
