@@ -85,7 +85,7 @@ Public Class HomeownerActivityReportDetailCC
                     mTAcctIDS = New ArrayList
 
                     sSQL = "EXEC LoadClientTransactionAccounts " & iNull(ClientID, 1)
-                    DT.SelectFill(sSQL, "TempTA", mDS, erMsg)
+                    If Not DT.SelectFill(sSQL, "TempTA", mDS, erMsg) Then Return False
                     For Each drAcct In mDS.Tables("TempTA").Rows
                         If Not mTAcctIDS.Contains(iNull(drAcct!SystemTAcctID)) Then mTAcctIDS.Add(iNull(drAcct!SystemTAcctID))
                     Next
@@ -547,7 +547,7 @@ Public Class HomeownerActivityReportDetailCC
                 sbHTML.Append("</thead>")
                 sbHTML.Append(Chr(13) & Chr(10))
 
-                mDS.Tables(0).Columns.Add("Adj")
+                mDS.Tables(0).Columns.Add("Adj", GetType(Decimal))
                 For Each dr As DataRow In mDS.Tables(0).Rows
                     dr("Adj") = decNull(dr!PaymentAdjustments) - decNull(dr!ChargeAdjustments)
                 Next
@@ -593,8 +593,8 @@ Public Class HomeownerActivityReportDetailCC
                 Dim decBalanceTotal As Decimal = 0
                 Dim decAdjTotal As Decimal = 0
                 Dim eDetailLineType As UserReportDefinition.ColumnTypes = UserReportDefinition.ColumnTypes.HomeownerActivityOwner
+                Dim iCount As Integer = 0
                 For Each ur As UserReportDefinition.URDCol In mURD.URDColumns1
-                    Dim iCount As Integer = 0
                     Select Case ur.ColumnType
                         Case UserReportDefinition.ColumnTypes.HomeownerActivityPriorBalance, UserReportDefinition.ColumnTypes.HomeownerActivityCharges, _
                              UserReportDefinition.ColumnTypes.HomeownerActivityPayments, UserReportDefinition.ColumnTypes.HomeownerActivityAdj, _
@@ -663,6 +663,7 @@ Public Class HomeownerActivityReportDetailCC
                                     Case 0
                                         'charge
                                         For Each ur As UserReportDefinition.URDCol In mURD.URDColumns1
+                                            If Not ur.Include Then Continue For
                                             If ur.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
                                                 eCurrentColumnType = ur.ColumnType
                                             End If
@@ -684,6 +685,7 @@ Public Class HomeownerActivityReportDetailCC
                                     Case 1
                                         'Payment
                                         For Each ur As UserReportDefinition.URDCol In mURD.URDColumns1
+                                            If Not ur.Include Then Continue For
                                             If ur.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
                                                 eCurrentColumnType = ur.ColumnType
                                             End If
@@ -705,6 +707,7 @@ Public Class HomeownerActivityReportDetailCC
                                     Case 2
                                         'Charge Adj
                                         For Each ur As UserReportDefinition.URDCol In mURD.URDColumns1
+                                            If Not ur.Include Then Continue For
                                             If ur.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
                                                 eCurrentColumnType = ur.ColumnType
                                             End If
@@ -726,6 +729,7 @@ Public Class HomeownerActivityReportDetailCC
                                     Case 3
                                         'Payment Adj
                                         For Each ur As UserReportDefinition.URDCol In mURD.URDColumns1
+                                            If Not ur.Include Then Continue For
                                             If ur.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
                                                 eCurrentColumnType = ur.ColumnType
                                             End If
@@ -753,7 +757,9 @@ Public Class HomeownerActivityReportDetailCC
                     End If
                 Next
                 eCurrentColumnType = UserReportDefinition.ColumnTypes.Blank
+                sbHTML.Append("<tr>")
                 For Each ur As UserReportDefinition.URDCol In mURD.URDColumns1
+                    If Not ur.Include Then Continue For
                     If ur.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
                         eCurrentColumnType = ur.ColumnType
                     End If
