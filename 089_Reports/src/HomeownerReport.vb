@@ -191,9 +191,9 @@ Public Class HomeownerReport
                             i = 0
                         End If
                     Case AlmeVo.Enums.CustomFieldTypes.Telephone
-                        Dim dateX As DateTime = dNull(x.Item(mSortName), 0, True)
-                        Dim dateY As DateTime = dNull(y.Item(mSortName), 0, True)
-                        i = DateTime.Compare(dateX, dateY)
+                        Dim phoneX As String = sNull(x.Item(mSortName), 0, True)
+                        Dim phoneY As String = sNull(y.Item(mSortName), 0, True)
+                        i = Math.Sign(String.Compare(phoneX, phoneY, StringComparison.Ordinal))
                 End Select
 
                 If mSortOrder = UserReportDefinition.SortOrders.DESC Then
@@ -441,7 +441,7 @@ Public Class HomeownerReport
                     Case UserReportDefinition.ColumnTypes.HomeownerLotCity
                         orderBy = "City"
                     Case UserReportDefinition.ColumnTypes.HomeownerLotCountry
-                        orderBy = "State"
+                        orderBy = "Country"
                     Case UserReportDefinition.ColumnTypes.HomeownerLotNumber
                         reverseLot = True
                         orderBy = ""
