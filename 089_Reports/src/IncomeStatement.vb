@@ -323,13 +323,16 @@ Public Class IncomeStatement
 			' consumed by the period pass. They get only a YTD total, and their period Total keeps
 			' its default. These rows are sorted without SortOrder.
 			For Each dr As DataRow In mDSBalances.Tables("ytdBalances").Select("Used IS NULL", "CategoryName, AccountNumber")
+				If Not IsDBNull(dr.Item("Used")) Then Continue For
+				dr.Item("Used") = 1
 
 				'calculate the total for the child accounts with the parent account total
 				Dim TotBalance As Decimal = decNull(dr.Item("Balance"))
 				Dim TransCount As Integer = iNull(dr.Item("TransactionCount"))
-				For Each child As DataRow In mDSBalances.Tables("ytdBalances").Select("ParentID = " & iNull(dr.Item("AccountID")) & " AND CostCenterID = " & iNull(dr.Item("CostCenterID"), 1))
+				For Each child As DataRow In mDSBalances.Tables("ytdBalances").Select("Used IS NULL AND ParentID = " & iNull(dr.Item("AccountID")) & " AND CostCenterID = " & iNull(dr.Item("CostCenterID"), 1))
 					TotBalance += decNull(child.Item("Balance"))
 					TransCount += iNull(child.Item("TransactionCount"))
+					child.Item("Used") = 1
 				Next
 
 				If TransCount > 0 Then
