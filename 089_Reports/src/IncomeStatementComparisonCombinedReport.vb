@@ -302,7 +302,7 @@ Public Class IncomeStatementComparisonCombinedReport
                 Next
 
                 ' Child rows of ytdBalances and PRIORytdBalances not yet marked Used go into
-                ' YtdTotBalance and YTDBudgetedBal. Each adds one to the count, so any such row
+                ' budgetedBal and YTDBudgetedBal. Each adds one to the count, so any such row
                 ' forces the parent into the report.
                 Dim rowChild1 As DataRow
                 For Each rowChild1 In dtChildren
@@ -313,7 +313,7 @@ Public Class IncomeStatementComparisonCombinedReport
                     Dim dtChildren2 As DataRow() = mDSBalances.Tables("YTDBalances").Select("Used IS NULL AND AccountID =  " & xNullFunctions.iNull(rowChild1("AccountID")))
                     Dim rowsInCurrentYTDSelectTT As DataRow
                     For Each rowsInCurrentYTDSelectTT In dtChildren2
-                        YtdTotBalance += xNullFunctions.decNull(rowsInCurrentYTDSelectTT("Balance"))
+                        budgetedBal += xNullFunctions.decNull(rowsInCurrentYTDSelectTT("Balance"))
                         transactionCount += xNullFunctions.iNull(rowsInCurrentYTDSelectTT("TransactionCount"))
                         rowsInCurrentYTDSelectTT("Used") = 1
                         transactionCount += 1
@@ -381,19 +381,22 @@ Public Class IncomeStatementComparisonCombinedReport
             Dim dtChildrens As DataRow() = mDSBalances.Tables("ytdBalances").Select("Used IS NULL", "CategoryName, AccountNumber")
             Dim rowChilds As DataRow
             For Each rowChilds In dtChildrens
+                If Not IsDBNull(rowChilds("Used")) Then Continue For
+                rowChilds("Used") = 1
 
                 Dim totBalance As Decimal = CDec(xNullFunctions.decNull(rowChilds("Balance"), 0))
 
                 Dim transactionCount As Integer = xNullFunctions.iNull(rowChilds("TransactionCount"), 0)
                 Dim budgetedBal As Decimal = 0
                 Dim YTDBudgetedBal As Decimal = 0
-                ' Children are summed whether or not they are marked Used, and only one level
+                ' Children not yet marked Used are summed and then marked, only one level
                 ' deep.
-                Dim rowsInCurrentYTDSelect As DataRow() = mDSBalances.Tables("ytdBalances").Select("ParentID = " & xNullFunctions.iNull(rowChilds("AccountID")))
+                Dim rowsInCurrentYTDSelect As DataRow() = mDSBalances.Tables("ytdBalances").Select("Used IS NULL AND ParentID = " & xNullFunctions.iNull(rowChilds("AccountID")))
                 Dim rowInCurrentYTD As DataRow
                 For Each rowInCurrentYTD In rowsInCurrentYTDSelect
                     totBalance += xNullFunctions.decNull(rowInCurrentYTD("Balance"))
                     transactionCount += xNullFunctions.iNull(rowInCurrentYTD("TransactionCount"))
+                    rowInCurrentYTD("Used") = 1
                 Next
 
                 Dim dtChildren As DataRow()
