@@ -372,7 +372,7 @@ Public Class IncomeStatementComparisonReport
             rowChildInnerYTD("Used") = 1
 
             'get childs prior year balance
-            Dim rowChildrenYTDPriorAccounts() As DataRow = mDSBalances.Tables("PRIORYTDBalances").Select("Used IS NULL AND AccountID = " & xNullFunctions.iNull(rowChild("AccountID"), 0, True))
+            Dim rowChildrenYTDPriorAccounts() As DataRow = mDSBalances.Tables("PRIORYTDBalances").Select("Used IS NULL AND AccountID = " & xNullFunctions.iNull(rowChildInnerYTD("AccountID"), 0, True))
 
             ' The Select above names "PRIORYTDBalances", while the table was filled as
             ' "PRIORytdBalances". DataSet table lookup falls back to a case-insensitive match
@@ -442,7 +442,7 @@ Public Class IncomeStatementComparisonReport
 
           For Each rowYTDChild As DataRow In arYTDAccounts
             'get ytd balance
-            lastTotBalance = lastTotBalance + xNullFunctions.decNull(rowYTDChild("Balance"), 0, True, Nothing)
+            YTDTotBalance = YTDTotBalance + xNullFunctions.decNull(rowYTDChild("Balance"), 0, True, Nothing)
 
             'get transaction count
             iTransCount = iTransCount + xNullFunctions.iNull(rowYTDChild("TransactionCount"), 0, True)
@@ -668,7 +668,7 @@ Public Class IncomeStatementComparisonReport
       curAccount.YTDBudgeted = YTDBudgetedBal
 
       For Each rowChild As DataRow In mDSBalances.Tables("AnnualBudget").Select("AccountID = " & xNullFunctions.iNull(curAccount.AccountID, 1, True))
-        curAccount.AnnualBudget = xNullFunctions.decNull(rowChild("BudgetedAmount"), 0, True, Nothing)
+        curAccount.AnnualBudget += xNullFunctions.decNull(rowChild("BudgetedAmount"), 0, True, Nothing)
       Next
 
       Return curAccount
