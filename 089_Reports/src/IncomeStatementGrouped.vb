@@ -249,6 +249,11 @@ Public Class IncomeStatementGrouped
             Next
             'only those missing balance accounts
             For Each dr As DataRow In mDSBalances.Tables("ytdBalances").Select("Used IS NULL", "CategoryName, AccountNumber")
+                ' A child whose parent has its own YTD row is rolled into that parent instead of
+                ' being listed on its own.
+                If mDSBalances.Tables("ytdBalances").Select("AccountID = " & xNullFunctions.iNull(dr("ParentID"), 0, True)).Length > 0 Then
+                    Continue For
+                End If
                 Dim YTDtotBalance As Decimal = xNullFunctions.decNull(dr("Balance"), 0, True, Nothing)
                 Dim TransCount As Integer = xNullFunctions.iNull(dr("TransactionCount"), 0, True)
 
