@@ -39,7 +39,7 @@ Public Class IncomeStatementTrend
         ' Time of day is dropped so the range starts at midnight of the first day.
         mPostingStart = New DateTime(dPostingStart.Year, dPostingStart.Month, dPostingStart.Day, 0, 0, 0)
         ' The end is pushed to 23:59:59 so the whole last day is included. The month loop at
-        ' 68 depends on this to keep a range that ends on the end date.
+        ' 68 stops its last range on this end date.
         mPostingEnd = New DateTime(dPostingEnd.Year, dPostingEnd.Month, dPostingEnd.Day, 23, 59, 59)
         mbShowAccountNumber = bShowAccountNumber
         mNetIncomeLabel = sNetIncomeLabel
@@ -79,15 +79,13 @@ Public Class IncomeStatementTrend
             Dim mmStart As Date = mPostingStart
             mARDateRanges = New ArrayList
             ' Ranges are anchored to the day of mPostingStart, not to calendar months. Each
-            ' range ends the day before the same day next month, at midnight. The loop keeps a
-            ' range only while that end is before mPostingEnd. Because mPostingEnd is
-            ' 23:59:59, a range ending on the end date itself is kept: Jan 1 to Mar 31 gives
-            ' three ranges. Jan 15 to Mar 31 gives Jan 15–Feb 14 and Feb 15–Mar 14, and no
-            ' range for the rest of March. A span shorter than one such month gives no ranges
-            ' at all. AddMonths clamps to month end, so a Jan 31 start gives Jan 31–Feb 27,
-            ' and the next range starts Feb 28.
-            Do Until mmStart.AddMonths(1).AddDays(-1) >= mPostingEnd
-                Dim drobj As New DateRangeObject(mmStart, mmStart.AddMonths(1).AddDays(-1))
+            ' range ends the day before the same day next month, at midnight, or on the end
+            ' date when that comes first. Jan 1 to Mar 31 gives three ranges. Jan 15 to Mar 31
+            ' gives Jan 15–Feb 14, Feb 15–Mar 14 and Mar 15–Mar 31. A span shorter than one
+            ' such month gives a single range. AddMonths clamps to month end, so a Jan 31
+            ' start gives Jan 31–Feb 27, and the next range starts Feb 28.
+            Do Until mmStart > mPostingEnd
+                Dim drobj As New DateRangeObject(mmStart, If(mmStart.AddMonths(1).AddDays(-1) < mPostingEnd, mmStart.AddMonths(1).AddDays(-1), mPostingEnd.Date))
                 mARDateRanges.Add(drobj)
                 mmStart = mmStart.AddMonths(1)
             Loop
@@ -265,7 +263,7 @@ Public Class IncomeStatementTrend
             ' month table produced a used match for. They get a YTD figure but no period
             ' amounts. They are ordered by CategoryName and AccountNumber only, without
             ' SortOrder, and are added after the accounts from the monthly pass.
-            For Each drQ As DataRow In mDSBalances.Tables("ytdBalances").Select("Used IS NULL", "CategoryName, AccountNumber")
+            For Each drQ As DataRow In mDSBalances.Tables("ytdBalances").Select("Used IS NULL AND (ParentID = 0 OR ParentID IS NULL)", "CategoryName, AccountNumber")
                 Dim decYTDAmount As Decimal = decNull(drQ("Balance"), 0, True)
                 Dim intTotTransCount As Integer = iNull(drQ("TransactionCount"), 0, True)
 
@@ -818,13 +816,13 @@ Public Class IncomeStatementTrend
                 For Each ccCategory As CCCategory In PrimObj.Categories
                     decTotTotalAmount = 0
                     HTML.Append("<tr><td colspan=""" + totColumnCount.ToString + """><u>")
-                    HTML.Append(ccCategory.CategoryName)
+                    HTML.Append(System.Net.WebUtility.HtmlEncode(ccCategory.CategoryName))
                     HTML.Append("</u></td></tr>")
                     ccCategory.AccountTypes.Sort()
                     For Each ccAccountType As CCAccountType In ccCategory.AccountTypes
                         HTML.Append("<tr>")
                         HTML.Append("<td>")
-                        HTML.Append(ccAccountType.ToString)
+                        HTML.Append(System.Net.WebUtility.HtmlEncode(ccAccountType.ToString))
                         HTML.Append("</td>")
                         'First get each total into the row 
                         'need to do this because cost centers need to be looped through and then for each cost center you need to be in each td if it has a total
@@ -888,7 +886,7 @@ Public Class IncomeStatementTrend
                     HTML.Append("<td width=")
                     HTML.Append(col1Width)
                     HTML.Append("><u>Total ")
-                    HTML.Append(ccCategory.CategoryName)
+                    HTML.Append(System.Net.WebUtility.HtmlEncode(ccCategory.CategoryName))
                     HTML.Append("</u></td>")
                     decTotTotalAmount = 0
                     For Each CostCenter As CostCenter In PrimObj.CostCenters
