@@ -276,7 +276,7 @@ Public Class IncomeStatementTrendByPeriod
             ' Accounts with activity in the range but no top-level row in any period table are
             ' added here. They get a YTD total and no period amounts, so their month cells print
             ' 0.00. This pass orders by CategoryName and AccountNumber, without SortOrder.
-            For Each drYTDBalance As System.Data.DataRow In mDSBalances.Tables("ytdBalances").Select("Used IS NULL", "CategoryName, AccountNumber")
+            For Each drYTDBalance As System.Data.DataRow In mDSBalances.Tables("ytdBalances").Select("Used IS NULL AND (ParentID = 0 OR ParentID IS NULL)", "CategoryName, AccountNumber")
                 Dim YTDBalance As Decimal = xNullFunctions.decNull(drYTDBalance("Balance"), 0, True, Nothing)
                 Dim TransCount As Integer = xNullFunctions.iNull(drYTDBalance("TransactionCount"), 0, True)
                 For Each drYTDChildBalance As DataRow In mDSBalances.Tables("ytdBalances").Select("ParentID = " & xNullFunctions.iNull(drYTDBalance("AccountID"), 0, True))
