@@ -441,6 +441,9 @@ Public Class IncomeStatementTrendByPeriodCC
             ' top-level rows. They get a YTD total but no period amounts, so their month
             ' columns show 0.00.
             For Each dr As DataRow In mDSBalances.Tables("ytdBalances").Select("Used IS NULL", "SortOrder, CategoryName, AccountNumber")
+                ' A child whose parent has its own YTD row is folded into that parent instead of
+                ' being listed on its own.
+                If mDSBalances.Tables("ytdBalances").Select("AccountID = " & AlmeVo.xNullFunctions.iNull(dr.Item("ParentID"))).Length > 0 Then Continue For
 
                 Dim TotBal As Decimal = AlmeVo.xNullFunctions.decNull(dr.Item("Balance"))
                 Dim TotTrans As Integer = AlmeVo.xNullFunctions.iNull(dr.Item("TransactionCount"))
