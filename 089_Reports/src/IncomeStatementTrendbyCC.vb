@@ -648,6 +648,7 @@ Public Class IncomeStatementTrendbyCC
 
                     ''**************************************************************
                     HTML.Append("</script></head><body>")
+                    Dim iBodyStart As Integer = HTML.Length
 
 
                     HTML.Append(Functions.BuildStyleSection(mURD, True, 0))
@@ -766,7 +767,7 @@ Public Class IncomeStatementTrendbyCC
                                 sDAta = ""
                             End If
                             HTML.Append(sDAta)
-                            If (dkCol.ColumnName.Trim.ToLower.StartsWith("Accounts") Or _
+                            If (dkCol.ColumnName.Trim.ToLower.StartsWith("accounts") Or _
                                 dkCol.ColumnName.Trim.ToLower = "periodtotal" Or _
                                 dkCol.ColumnName.Trim.ToLower = "ytdtotal") AndAlso _
                                 dtReportRows.Columns.IndexOf(dkCol) <= dtReportRows.Columns.Count - 1 Then
@@ -781,8 +782,9 @@ Public Class IncomeStatementTrendbyCC
                     HTML.Append("</td></tr></table>")
                     HTML.Append("</td></tr></table>")
                     HTML.Append(vbNewLine)
+                    Dim iBodyEnd As Integer = HTML.Length
                     HTML.Append("</body></html>")
-                    mHTML = HTML.ToString
+                    mHTML &= HTML.ToString(iBodyStart, iBodyEnd - iBodyStart)
                     Return True
 
                 Catch ex As Exception
