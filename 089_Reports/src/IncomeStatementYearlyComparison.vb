@@ -705,9 +705,9 @@ Public Class IncomeStatementYearlyComparison
                         End If
 
 
-                        ' Both reserve sections are written only when reserve income has items,
+                        ' Both reserve sections are written only when either reserve type has items,
                         ' and only then do their GrandTotals exist.
-                        If mReserveIncome.HasItems Then
+                        If mReserveIncome.HasItems Or mReserveExpense.HasItems Then
                             objHTML.Append("<tr><td>&nbsp;</td></tr>")
                             If Not AddPrimaryObjSection(mReserveIncome, objHTML, col1Width, standardColWid, totalColumnCount, Nothing, Nothing, showYTDBudget, showFYComparisons, showYTDBalance, erMsg) Then
                                 Return False
@@ -720,7 +720,7 @@ Public Class IncomeStatementYearlyComparison
                         ' Operating net income subtracts expense from income totals that are
                         ' already positive, which needs both sections above to have run.
                         AddNetIncomeLine(objHTML, mIncome, mExpense, "Operating Net Income", Nothing)
-                        If mReserveIncome.HasItems Then
+                        If mReserveIncome.HasItems Or mReserveExpense.HasItems Then
                             AddNetIncomeLine(objHTML, mReserveIncome, mReserveExpense, "Reserve Net Income", Nothing)
                         End If
                         objHTML.Append("<tr><td>&nbsp;</td></tr>")
