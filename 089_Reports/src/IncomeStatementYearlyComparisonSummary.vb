@@ -636,9 +636,9 @@ Public Class IncomeStatementYearlyComparisonSummary
 
                     If Not AddPrimaryObjSection(mIncome, HTML, sCol1Wid, sColWid, iColCount, Nothing, Nothing, bShowNetIncome, bShowIncome, bShowExpenses, erMsg) Then Return False
                     If Not AddPrimaryObjSection(mExpense, HTML, sCol1Wid, sColWid, iColCount, Nothing, Nothing, bShowNetIncome, bShowIncome, bShowExpenses, erMsg) Then Return False
-                    ' Both reserve sections, and the reserve net line, depend only on reserve
-                    ' income having items.
-                    If mReserveIncome.HasItems Then
+                    ' Both reserve sections, and the reserve net line, show when either reserve
+                    ' type has items.
+                    If mReserveIncome.HasItems Or mReserveExpense.HasItems Then
                         HTML.Append("<tr><td>&nbsp;</td></tr>")
                         If Not AddPrimaryObjSection(mReserveIncome, HTML, sCol1Wid, sColWid, iColCount, Nothing, Nothing, bShowNetIncome, bShowIncome, bShowExpenses, erMsg) Then Return False
                         If Not AddPrimaryObjSection(mReserveExpense, HTML, sCol1Wid, sColWid, iColCount, Nothing, Nothing, bShowNetIncome, bShowIncome, bShowExpenses, erMsg) Then Return False
@@ -646,7 +646,7 @@ Public Class IncomeStatementYearlyComparisonSummary
 
                     ' Must follow the section calls, which fill GrandTotals and GrandBudgetTotal.
                     AddNetIncomeLine(HTML, mIncome, mExpense, "Operating Net Income", Nothing)
-                    If mReserveIncome.HasItems Then
+                    If mReserveIncome.HasItems Or mReserveExpense.HasItems Then
                         AddNetIncomeLine(HTML, mReserveIncome, mReserveExpense, "Reserve Net Income", Nothing)
                     End If
 
