@@ -201,9 +201,9 @@ Public Class InterestReport
                         For Each dc As DataGridViewColumn In alColumns
                             If dc.Visible Then
                                 ' iCC counts visible columns up to and including the first amount
-                                ' column, blank-header ones too. With visible Account, Name,
+                                ' column, skipping blank-header ones the rows never render. With visible Account, Name,
                                 ' Amount, iCC ends at 3 and the "Total:" label spans 2 columns.
-                                If mColIndexOfTotal < 0 Then iCC += 1
+                                If mColIndexOfTotal < 0 AndAlso dc.HeaderText <> "" Then iCC += 1
                                 If dc.HeaderText <> "" Then
                                     If TypeOf dc Is DataGridViewTextBoxColumn Then
                                         If dc.HeaderText.Trim.ToLower = "amount" Then
@@ -214,7 +214,7 @@ Public Class InterestReport
                                             ' value that cannot convert to a number throws, and
                                             ' the report ends with erMsg set.
                                             mTotal += dr.Cells.Item(mDG.Columns.IndexOf(dc)).Value
-                                            If mColIndexOfTotal < 0 Then mColIndexOfTotal = mDG.Columns.IndexOf(dc)
+                                            If mColIndexOfTotal < 0 Then mColIndexOfTotal = iCC - 1
                                         ElseIf dc.HeaderText = "ü" Then
                                             sb.Append("<td align=""right"">&nbsp;&nbsp;&nbsp;</td>")
                                         Else
@@ -242,25 +242,27 @@ Public Class InterestReport
                     End If
                 Next
                 sb.Append("<tr>")
+                Dim iFooterCol As Integer = -1
                 For Each dc As DataGridViewColumn In alColumns
                     If dc.Visible Then
                         ' The total row is only filled when the title does not contain "gl report
                         ' ".
                         If ReportTitle.ToLower.IndexOf("gl report ") < 0 Then
                             If dc.HeaderText <> "" Then
+                                iFooterCol += 1
                                 ' Footer layout: the total sits in the amount column, the "Total:"
                                 ' label in the column just before it, and blank cells follow.
                                 ' Earlier columns emit no cell because the label's colspan covers
                                 ' them.
-                                If dc.DisplayIndex = mColIndexOfTotal Then
+                                If iFooterCol = mColIndexOfTotal Then
                                     sb.Append("<td align=""right""><b>")
                                     ' FormatCurrency uses the current culture's currency symbol,
                                     ' rounded to 2 decimals.
                                     sb.Append(FormatCurrency(mTotal, 2))
                                     sb.Append("</b></td>")
-                                ElseIf dc.DisplayIndex = mColIndexOfTotal - 1 Then
+                                ElseIf iFooterCol = mColIndexOfTotal - 1 Then
                                     sb.Append("<td colspan=""" & (iCC - 1) & """ align=""right""><b>Total:</b></td>")
-                                ElseIf dc.DisplayIndex > mColIndexOfTotal Then
+                                ElseIf iFooterCol > mColIndexOfTotal Then
                                     sb.Append("<td>&nbsp;</td>")
                                 End If
                             End If
