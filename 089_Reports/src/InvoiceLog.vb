@@ -209,7 +209,7 @@ Public Class InvoiceLog
                                         End If
                                     Else
                                         sbHTMLBody.Append("<td align=""left"">")
-                                        sbHTMLBody.Append(xNullFunctions.bNull(Me.mDGWFA.GetCellValue(row, Me.mDGWFA.Columns.IndexOf(c))))
+                                        sbHTMLBody.Append(xNullFunctions.sNull(Me.mDGWFA.GetCellValue(row, Me.mDGWFA.Columns.IndexOf(c))))
                                         sbHTMLBody.Append("</td>")
                                     End If
                                 End If
@@ -292,7 +292,7 @@ Public Class InvoiceLog
                                         End If
                                     Else
                                         sbHTMLBody.Append("<td align=""left"">")
-                                        sbHTMLBody.Append(xNullFunctions.bNull(Me.mdgGLEntries.GetCellValue(row, Me.mdgGLEntries.Columns.IndexOf(c))))
+                                        sbHTMLBody.Append(xNullFunctions.sNull(Me.mdgGLEntries.GetCellValue(row, Me.mdgGLEntries.Columns.IndexOf(c))))
                                         sbHTMLBody.Append("</td>")
                                     End If
                                 End If
