@@ -408,7 +408,7 @@ Public Class InvoiceProofReport
                                 sb.Append(vbCrLf)
                             Next
                             ' This is a spacer row between invoices.
-                            sb.Append("<tr><td>&nbsp;</td><tr>")
+                            sb.Append("<tr><td>&nbsp;</td></tr>")
                             sb.Append(vbCrLf)
                         End If
 
@@ -506,7 +506,7 @@ Public Class InvoiceProofReport
                                 sb.Append("</tr>")
                                 sb.Append(vbCrLf)
                             Next
-                            sb.Append("<tr><td>&nbsp;</td><tr>")
+                            sb.Append("<tr><td>&nbsp;</td></tr>")
                             sb.Append(vbCrLf)
                         End If
                     Next
