@@ -570,7 +570,7 @@ Public Class KnowledgeBaseDetailedReport
                     sb.Append(vbCrLf)
                 End If
 
-                sb.Append("</td></tr>")
+                sb.Append("</table></body></html>")
 
                 ' mHTML is assigned only after the whole page has been built. If an exception
                 ' occurs, it keeps its earlier value.
