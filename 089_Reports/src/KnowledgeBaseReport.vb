@@ -250,7 +250,7 @@ Public Class KnowledgeBaseReport
                                             sb.Append("<td>&nbsp;</td>")
                                             sb.Append("<td>&nbsp;</td>")
                                             sb.Append("<td>")
-                                            sb.Append(tnVio.GetValue(0))
+                                            sb.Append(System.Net.WebUtility.HtmlEncode(Convert.ToString(tnVio.GetValue(0))))
                                             sb.Append("</td>")
                                             sb.Append("</tr>")
 
@@ -268,7 +268,7 @@ Public Class KnowledgeBaseReport
                                                     sb.Append("<td>&nbsp;</td>")
                                                     sb.Append("<td>&nbsp;</td>")
                                                     sb.Append("<td><i>&nbsp;&nbsp;&nbsp;&nbsp;RA:&nbsp;")
-                                                    sb.Append(kb1.RequiredActionDisplayText)
+                                                    sb.Append(System.Net.WebUtility.HtmlEncode(kb1.RequiredActionDisplayText))
                                                     sb.Append("</i></td>")
                                                     sb.Append("</tr>")
 
@@ -320,7 +320,7 @@ Public Class KnowledgeBaseReport
                                             sb.Append("<td>&nbsp;</td>")
                                             sb.Append("<td>&nbsp;</td>")
                                             sb.Append("<td>")
-                                            sb.Append(tnVio.GetValue(0))
+                                            sb.Append(System.Net.WebUtility.HtmlEncode(Convert.ToString(tnVio.GetValue(0))))
                                             sb.Append("</td>")
                                             sb.Append("</tr>")
 
@@ -333,7 +333,7 @@ Public Class KnowledgeBaseReport
                                                     sb.Append("<td>&nbsp;</td>")
                                                     sb.Append("<td>&nbsp;</td>")
                                                     sb.Append("<td><i>&nbsp;&nbsp;&nbsp;&nbsp;RA:&nbsp;")
-                                                    sb.Append(kb1.RequiredActionDisplayText)
+                                                    sb.Append(System.Net.WebUtility.HtmlEncode(kb1.RequiredActionDisplayText))
                                                     sb.Append("</i></td>")
                                                     sb.Append("</tr>")
 
