@@ -158,6 +158,9 @@ Public Class LeaseProfile
             amount=decNull(R("Amount"))
           case -1
             ' The charge is split evenly across mTotalUnits. Example: 900 / 3 = 300.00.
+            If mTotalUnits = 0 Then
+              mTotalUnits = 1
+            End If
             amount=Math.Round(decNull(R("Amount")) / mTotalUnits,2)
           case -2
             ' This is the per-square-foot rate times this row's BillableSQFT. Example: 3.00 * 1500
@@ -591,7 +594,7 @@ End Sub
         sb.Append("<td colspan=""" & 1 & """>Pro-Rata Share:</td>")
         ' The stored value is a percent, so it is divided by 100 before FormatPercent. Example:
         ' "12.5" gives 12.50%.
-        sb.Append("<td colspan=""" & 1 & """>" & FormatPercent(decNull(cDbl(mPercentOwnerShip) / 100),2) & "</td>")
+        sb.Append("<td colspan=""" & 1 & """>" & If(mPercentOwnerShip = "", "", FormatPercent(decNull(cDbl(mPercentOwnerShip) / 100),2)) & "</td>")
         sb.Append("<td colspan=""" & 1 & """></td>")
         sb.Append("<td colspan=""" & 1 & """></td>")
         sb.Append("<td colspan=""" & 4 & """></td>")
