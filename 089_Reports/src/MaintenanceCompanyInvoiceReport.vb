@@ -244,11 +244,11 @@ Public Class MaintenanceCompanyInvoiceReport
                sb.Append("<tr>")
                sb.Append(vbCrLf)
                sb.Append("<td align=""left"">")
-               sb.Append(sNull(row("ClientName")))
+               sb.Append(System.Net.WebUtility.HtmlEncode(sNull(row("ClientName"))))
                sb.Append("</td>")
                sb.Append(vbCrLf)
                sb.Append("<td align=""left"">")
-               sb.Append(sNull(row("PayeeName")))
+               sb.Append(System.Net.WebUtility.HtmlEncode(sNull(row("PayeeName"))))
                sb.Append("</td>")
                sb.Append(vbCrLf)
 
@@ -259,7 +259,7 @@ Public Class MaintenanceCompanyInvoiceReport
                sb.Append(vbCrLf)
 
                sb.Append("<td align=""left"">")
-               sb.Append(sNull(row("InvoiceNumber")))
+               sb.Append(System.Net.WebUtility.HtmlEncode(sNull(row("InvoiceNumber"))))
                sb.Append("</td>")
                sb.Append(vbCrLf)
 
@@ -279,7 +279,7 @@ Public Class MaintenanceCompanyInvoiceReport
                ' at the top of the loop therefore compares the next row against the previous
                ' client.
                curID = iNull(row("ClientID"))
-               sClientName = sNull(row("ClientName"))
+               sClientName = System.Net.WebUtility.HtmlEncode(sNull(row("ClientName")))
                dClientSubTotal += decNull(row("Amount"))
                dGrandTotal += decNull(row("Amount"))
 
