@@ -329,7 +329,7 @@ Public Class MaintenanceReport
                 Else
                     ' An end date at or before the value dNull gives for Nothing counts as no end
                     ' date, so only the start date shows.
-                    If Me._dateEnd <= xNullFunctions.dNull(Nothing, 0, True) Then
+                    If Not Me._dateEnd.HasValue OrElse Me._dateEnd.Value <= xNullFunctions.dNull(Nothing, 0, True) Then
                         sDate = CStr(Me._dateStart?.ToShortDateString())
                     Else
                         sDate = CStr(Me._dateStart?.ToShortDateString()) & " to " & CStr(Me._dateEnd?.ToShortDateString())
@@ -783,7 +783,7 @@ Public Class MaintenanceReport
             HTML.AppendLine("      <td align=""right"" valign=""top"" style=""font-size:9pt;"">")
             HTML.AppendLine("         Pictures:&nbsp;&nbsp;")
             HTML.AppendLine("      </td>")
-            HTML.AppendLine("      <td valign=""top"" colspan=""" & IIf(actionRows >= 2, 6, 9) & """>")
+            HTML.AppendLine("      <td valign=""top"" colspan=""" & IIf(actionRows >= 2, 6, 6) & """>")
             HTML.AppendLine("         " & sPics)
             HTML.AppendLine("      </td>")
             HTML.AppendLine("   </tr>")
@@ -894,22 +894,21 @@ Public Class MaintenanceReport
                     Dim Bytes As Byte() = Nothing
                     Dim objStream As MemoryStream = New MemoryStream
                     Dim bmp As System.Drawing.Bitmap = Nothing
+                    Dim b As System.Drawing.Bitmap = Nothing
 
                     Globals.DT.DownloadObject(Bytes, "PicsandRecs", "PicRecID", "PicRecBLOB", xNullFunctions.iNull(dr("PicRecID"), 0, True), sCmd)
                     ' A picture whose bytes come back as Nothing is skipped and not counted.
                     If Bytes Is Nothing Then Continue For
                     objStream.Write(Bytes, 0, Bytes.Length)
+                    Dim H As Decimal
+                    Dim W As Decimal
+                    Try
                     bmp = New System.Drawing.Bitmap(objStream)
-                    objStream.Close()
-                    objStream.Dispose()
-                    objStream = Nothing
 
                     GCwrap.Collect()
 
                     ' If the bitmap is taller than it is wide then scale it down according
                     ' to its Height or Else scale it down as per the width.
-                    Dim H As Decimal
-                    Dim W As Decimal
                     ' The longer side becomes imgSize and the other keeps the ratio: 400 wide by
                     ' 300 high gives W 100 and H 75; 300 wide by 600 high gives W 50 and H 100; a
                     ' square image takes the Else branch and gives 100 by 100.
@@ -925,7 +924,7 @@ Public Class MaintenanceReport
                     If Not IO.Directory.Exists(AlmeVo.Globals.gUserSettingsPath & "PicRecs") Then IO.Directory.CreateDirectory(AlmeVo.Globals.gUserSettingsPath & "PicRecs")
                     ' The copy keeps the source's full dimensions; the 100-pixel size applies only
                     ' through the img height and width attributes.
-                    Dim b As New System.Drawing.Bitmap(bmp)
+                    b = New System.Drawing.Bitmap(bmp)
 
                     b.Save(AlmeVo.Globals.gUserSettingsPath & "PicRecs\" & xNullFunctions.iNull(dr("PicRecID"), 0, True) & ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
 
@@ -934,6 +933,14 @@ Public Class MaintenanceReport
                     bmp = Nothing
                     b.Dispose()
                     b = Nothing
+                    objStream.Close()
+                    objStream.Dispose()
+                    objStream = Nothing
+                    Finally
+                        If b IsNot Nothing Then b.Dispose()
+                        If bmp IsNot Nothing Then bmp.Dispose()
+                        If objStream IsNot Nothing Then objStream.Dispose()
+                    End Try
 
                     GCwrap.Collect()
 
