@@ -3,6 +3,7 @@ Imports ThemeTools.ThemeTools
 Imports CommonClasses
 Imports CommonClasses.ReportBase
 Imports LoggingService
+Imports System.Net
 
 ''' <summary>
 ''' Renders an open-transactions statement from what a DataGridView currently shows: visible
@@ -151,24 +152,24 @@ Public Class OpenTransactionsReport
 						sHTML.Append("<tr><td><table width=""100%"" class=""bodyStyle"" cellspacing=""0"" cellpadding=""0"" border=""0"">")
 
 						Dim colCount As Integer = mdg.Columns.Count
+						Dim visibleCount As Integer = mdg.Columns.GetColumnCount(DataGridViewElementStates.Visible)
 						Dim midpoint As Integer = Math.Floor(colCount / 2)
 						Dim isUneven As Boolean = IIf(colCount Mod 2 = 0, False, True)
 
 						Dim leftColSpan As Integer = 0
 						Dim rightColSpan As Integer = 2
 
-						' The spans are computed from all columns, hidden ones included, while
-						' header and data cells are written only for visible columns. For example,
-						' 8 columns with 2 hidden give spans of 6 and 2 over 6 data cells.
-						leftColSpan = colCount - rightColSpan
+						' The spans are computed from the visible columns, the same columns for
+						' which header and data cells are written.
+						leftColSpan = visibleCount - rightColSpan
 						sHTML.Append("<tr><td class=""header"" colspan=""")
-						sHTML.Append(mdg.ColumnCount)
+						sHTML.Append(visibleCount)
 						sHTML.Append(""">")
 						sHTML.Append(ReportTitle)
 						sHTML.Append("</td></tr>")
 						If ClientName <> "" Then
 							sHTML.Append("<tr><td class=""header"" colspan=""")
-							sHTML.Append(mdg.ColumnCount)
+							sHTML.Append(visibleCount)
 							sHTML.Append(""">")
 							sHTML.Append(ClientName)
 							sHTML.Append("</td></tr>")
@@ -176,7 +177,7 @@ Public Class OpenTransactionsReport
 
 						If mTransAccount <> "" Then
 							sHTML.Append("<tr><td class=""header"" colspan=""")
-							sHTML.Append(mdg.ColumnCount)
+							sHTML.Append(visibleCount)
 							sHTML.Append(""">Account#: ")
 							sHTML.Append(mTransAccount)
 							sHTML.Append("</td></tr>")
@@ -184,7 +185,7 @@ Public Class OpenTransactionsReport
 						sHTML.Append("<tr><td class=""headerL"" align=""left"" colspan=""")
 						sHTML.Append(leftColSpan.ToString)
 						sHTML.Append(""">")
-						sHTML.Append(mDisplayName)
+						sHTML.Append(WebUtility.HtmlEncode(mDisplayName))
 						sHTML.Append("</td>")
 						sHTML.Append("<td class=""headerL"" align=""left"" colspan=""")
 						sHTML.Append(rightColSpan.ToString)
@@ -193,16 +194,16 @@ Public Class OpenTransactionsReport
 						sHTML.Append("<tr><td class=""headerL"" align=""left"" colspan=""")
 						sHTML.Append(leftColSpan.ToString)
 						sHTML.Append(""">")
-						sHTML.Append(mMailingAddress1)
+						sHTML.Append(WebUtility.HtmlEncode(mMailingAddress1))
 						' The unit number is appended only when it is present, for example "100
 						' Main St #12".
-						sHTML.Append(IIf(mMailingUnitNumber <> "", " #" & mMailingUnitNumber, ""))
+						sHTML.Append(IIf(mMailingUnitNumber <> "", " #" & WebUtility.HtmlEncode(mMailingUnitNumber), ""))
 						sHTML.Append("</td>")
 						sHTML.Append("<td class=""headerL"" align=""right"" colspan=""")
 						sHTML.Append(rightColSpan.ToString)
 						sHTML.Append(""">")
-						sHTML.Append(mUnitAddress1)
-						sHTML.Append(IIf(mUnitUnitNumber <> "", " #" & mUnitUnitNumber, ""))
+						sHTML.Append(WebUtility.HtmlEncode(mUnitAddress1))
+						sHTML.Append(IIf(mUnitUnitNumber <> "", " #" & WebUtility.HtmlEncode(mUnitUnitNumber), ""))
 						sHTML.Append("</td></tr>")
 
 						' The second address row is written when either side has a second line.
@@ -211,23 +212,23 @@ Public Class OpenTransactionsReport
 							sHTML.Append("<tr><td class=""headerL"" align=""left"" colspan=""")
 							sHTML.Append(leftColSpan.ToString)
 							sHTML.Append(""">")
-							sHTML.Append(mMailingAddress2)
+							sHTML.Append(WebUtility.HtmlEncode(mMailingAddress2))
 							sHTML.Append("</td>")
 							sHTML.Append("<td class=""headerL"" align=""right"" colspan=""")
 							sHTML.Append(rightColSpan.ToString)
 							sHTML.Append(""">")
-							sHTML.Append(mUnitAddress2)
+							sHTML.Append(WebUtility.HtmlEncode(mUnitAddress2))
 							sHTML.Append("</td></tr>")
 						End If
 						sHTML.Append("<tr><td class=""headerL"" align=""left"" colspan=""")
 						sHTML.Append(leftColSpan.ToString)
 						sHTML.Append(""">")
-						sHTML.Append(mMailingCSZ)
+						sHTML.Append(WebUtility.HtmlEncode(mMailingCSZ))
 						sHTML.Append("</td>")
 						sHTML.Append("<td class=""headerL"" align=""right"" colspan=""")
 						sHTML.Append(rightColSpan.ToString)
 						sHTML.Append(""">")
-						sHTML.Append(mUnitCSV)
+						sHTML.Append(WebUtility.HtmlEncode(mUnitCSV))
 						sHTML.Append("</td></tr>")
 
 						sHTML.Append("<tr><td>&nbsp;</td></tr>")
@@ -245,7 +246,7 @@ Public Class OpenTransactionsReport
 								Else
 									sHTML.Append("<th align=""left"">")
 								End If
-								sHTML.Append(dgvc.HeaderText)
+								sHTML.Append(WebUtility.HtmlEncode(dgvc.HeaderText))
 								sHTML.Append("</th>")
 							End If
 						Next
@@ -271,7 +272,7 @@ Public Class OpenTransactionsReport
 										' This prints the cell's raw Value, not its
 										' FormattedValue, so format strings set on the grid, such
 										' as currency, are not applied.
-										sHTML.Append(AlmeVo.xNullFunctions.sNull(mdgvr.Cells(j).Value, , True).ToString)
+										sHTML.Append(WebUtility.HtmlEncode(AlmeVo.xNullFunctions.sNull(mdgvr.Cells(j).Value, , True).ToString))
 										sHTML.Append("</td>")
 									End If
 								Next
@@ -295,7 +296,7 @@ Public Class OpenTransactionsReport
 											sHTML.Append("<td align=""left"">")
 										End If
 
-										sHTML.Append(AlmeVo.xNullFunctions.sNull(dgVR.Cells(j).Value, , True).ToString)
+										sHTML.Append(WebUtility.HtmlEncode(AlmeVo.xNullFunctions.sNull(dgVR.Cells(j).Value, , True).ToString))
 										sHTML.Append("</td>")
 									End If
 								Next
