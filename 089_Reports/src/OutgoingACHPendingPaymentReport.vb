@@ -218,7 +218,7 @@ Public Class OutgoingACHPendingPaymentReport
                     iLocation = iNull(dr("ClientID"))
                     ' Taken from the row just counted, so the next totals row is labeled with
                     ' this client's name.
-                    sLocation = sNull(dr("ClientName"))
+                    sLocation = System.Net.WebUtility.HtmlEncode(sNull(dr("ClientName")))
                     iClientItemCount += 1
                     dClientAmountTotal += decNull(dr("Amount"))
                     iItemsTotal += 1
@@ -226,11 +226,11 @@ Public Class OutgoingACHPendingPaymentReport
 
                     sb.Append("<tr>")
                     sb.Append("<td align=""left"">")
-                    sb.Append(sNull(dr("ClientName")))
+                    sb.Append(System.Net.WebUtility.HtmlEncode(sNull(dr("ClientName"))))
                     sb.Append("</td>")
                     sb.Append("<td align=""left"">&nbsp;</td>")
                     sb.Append("<td align=""left"">")
-                    sb.Append(sNull(dr("PayeeName")))
+                    sb.Append(System.Net.WebUtility.HtmlEncode(sNull(dr("PayeeName"))))
                     sb.Append("</td>")
                     sb.Append("<td align=""left"">&nbsp;</td>")
                     sb.Append("<td align=""center"">")
