@@ -388,7 +388,6 @@ Public Class OwnerRosterReport
                         sAllPhones = ""
                         sAllParkingSach = ""
                     End If
-                    b.Append("<tr>")
                     sAllOwners &= "<table width=""100%"" class=""bodyStyle"" border=""0"">"
                     ' Despite its name, this cell collects the owner's phone lines and is shown
                     ' under "Owner Phone Numbers". The owner's e-mails are listed in the
