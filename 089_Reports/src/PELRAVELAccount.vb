@@ -129,12 +129,12 @@ Public Class PELRAVELAccount
 
     ''' <summary>
     ''' Recursive: this account's own Total plus each child's CalculatedTotal. Every item in
-    ''' ChildAccounts must be a ReportAccount, or the loop's cast throws.
+    ''' ChildAccounts must be a PELRAVELAccount, or the loop's cast throws.
     ''' </summary>
     Public ReadOnly Property CalculatedTotal() As Decimal
         Get
             Dim tot As New Decimal(0)
-            For Each cra As ReportAccount In ChildAccounts
+            For Each cra As PELRAVELAccount In ChildAccounts
                 tot += cra.CalculatedTotal
             Next
 
