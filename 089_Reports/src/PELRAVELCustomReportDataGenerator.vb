@@ -324,7 +324,7 @@ Public Class PELRAVELCustomReportDataGenerator
 
             'These two routines should run the MeetingQuery Report without the current year's results to give us the YTD Actual Amounts ytdBalances table 
             Dim alPriorYearParams As New ArrayList
-            alPriorYearParams.Add(BuildParam.BuildParam(OleDb.OleDbType.Integer, Me.mCurrentBudgetID, "@BudgetID", ParameterDirection.Input, 0))
+            alPriorYearParams.Add(BuildParam.BuildParam(OleDb.OleDbType.Integer, iPriorBudgetID, "@BudgetID", ParameterDirection.Input, 0))
 
             Dim myPriorYearParams() As OleDb.OleDbParameter = alPriorYearParams.ToArray(GetType(OleDb.OleDbParameter))
             If Not DT.ExecuteSPFill("[RPT_LoadAnnualBudget]", myPriorYearParams, "PriorBudget", Me.mDSBalances, erMsg) Then Return False
@@ -336,14 +336,15 @@ Public Class PELRAVELCustomReportDataGenerator
 
             Dim iProjectedStart = 1
             Dim projdtStart As Date = dtStartDate
-            ' This compares calendar month numbers, not months elapsed in the fiscal year. With
+            ' This counts the months elapsed in the fiscal year up to the posting end month. With
             ' fiscal start month 1 and posting end month 3, the loop steps to March and
-            ' iProjectedStart becomes 4. With start month 7 and end month 3, the loop does not run
-            ' and the result is 8. A posting end in month 12 gives 13.
-            While projdtStart.Month < mPostingEnd.Month
+            ' iProjectedStart becomes 4. With start month 7 and end month 3, the result is 10.
+            ' A posting end in the last fiscal month gives 13.
+            While projdtStart.Month <> mPostingEnd.Month
                 projdtStart = projdtStart.AddMonths(1)
+                iProjectedStart += 1
             End While
-            iProjectedStart = projdtStart.Month + 1
+            iProjectedStart += 1
 
             'Now get projected balances ending the year 
             sSQL = "EXEC [LoadReportingAccountBudgetByRangeByID] " & xNullFunctions.iNull(Me.ClientID, 1, True) & "," & xNullFunctions.iNull(iYear, 1, True) & "," & xNullFunctions.iNull(iProjectedStart, 1, True) & "," & xNullFunctions.iNull(12, 1, True) & "," & xNullFunctions.iNull(mCurrentBudgetID, 1, True)
@@ -689,11 +690,12 @@ Public Class PELRAVELCustomReportDataGenerator
             'If months start > month end month
 
             Dim FYStartDate As Date = New Date(year, mFYMonth, 1, 0, 0, 0)
-            ' Same fiscal-start rule as the forecast variance report; year again keeps the posting
-            ' end's calendar year.
+            ' Same fiscal-start rule as the forecast variance report; year then follows the
+            ' fiscal start's year.
             If FYStartDate >= mPostingEnd Then
                 FYStartDate = FYStartDate.AddYears(-1)
             End If
+            year = FYStartDate.Year
             FYStartDate.AddMinutes(-1)
             mPostingStart = FYStartDate
 
