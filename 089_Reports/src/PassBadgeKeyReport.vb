@@ -115,6 +115,7 @@ Public Class PassBadgeKeyReport
               sSort = "IssuedTo"
             Case UserReportDefinition.ColumnTypes.PBKLotNumber
               sSort = "LotNumber"
+              bUseLot = True
             Case UserReportDefinition.ColumnTypes.PBKOwner
               sSort = "PrimaryOwner"
             Case UserReportDefinition.ColumnTypes.PBKSerialNumber
@@ -151,9 +152,11 @@ Public Class PassBadgeKeyReport
 
               If Not sList.Contains(iNull(row("PBKID"), 0, True)) Then
                 sb.Append("<tr>")
+                ct = UserReportDefinition.ColumnTypes.Blank
 
                 For Each item As UserReportDefinition.URDCol In mURD.URDColumns1
                   If item.Include Then
+                    If item.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then ct = item.ColumnType
                     If item.ColumnType <> UserReportDefinition.ColumnTypes.PBKExpires Then
                       sb.Append("<td class=""") : sb.Append(ct.ToString()) : sb.Append(""" align=""")
                       sb.Append(item.TextAlign) : sb.Append(""">")
