@@ -410,6 +410,7 @@ Public Class PrePaidReport
                 For Each row As DataRow In mDS.Tables("total").Rows
                     If sNull(row("UnitNumber")) = "" Then
                         bShowLot = True
+                        Exit For
                     Else
                         bShowLot = False
                     End If
