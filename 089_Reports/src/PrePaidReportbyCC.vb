@@ -263,7 +263,7 @@ Public Class PrePaidReportbyCC
         'user defined report
         If Not (mURD Is Nothing) Then
             Try
-                Dim sb As New System.Text.StringBuilder("<!DOCTYPE html PUBLIC ""-//W3C//DTD XHTML 1.0 Transitional//EN"" ""http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd"">")
+                Dim sb As New System.Text.StringBuilder()
 
                 sb.Append("<tr><td><table width=""100%"" class=""bodyStyle"" cellspacing=""0"" cellpadding=""0"" border=""0"">")
 
@@ -456,7 +456,7 @@ Public Class PrePaidReportbyCC
 
                 sb.Append("</tr>")
 
-                sb.Append("</td></tr></table>")
+                sb.Append("</table></td></tr>")
                 mHTML &= sb.ToString
 
             Catch ex As Exception
@@ -467,7 +467,7 @@ Public Class PrePaidReportbyCC
         Else
             'use the default
             Try
-                Dim sb As New System.Text.StringBuilder("<!DOCTYPE html PUBLIC ""-//W3C//DTD XHTML 1.0 Transitional//EN"" ""http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd"">")
+                Dim sb As New System.Text.StringBuilder()
 
                 sb.Append("<tr><td><table width=""100%"" class=""bodyStyle"" cellspacing=""0"" cellpadding=""0"" border=""0"">")
 
@@ -506,6 +506,7 @@ Public Class PrePaidReportbyCC
                 For Each drLo As DataRow In mDS.Tables("total").Rows
                     If xNullFunctions.sNull(drLo("UnitNumber")) = "" Then
                         UseLots = True
+                        Exit For
                     Else
                         UseLots = False
                     End If
@@ -608,7 +609,7 @@ Public Class PrePaidReportbyCC
                 sb.Append("</td>")
                 sb.Append("</tr>")
 
-                sb.Append("</td></tr></table>")
+                sb.Append("</table></td></tr>")
                 mHTML &= sb.ToString
 
             Catch ex As Exception
