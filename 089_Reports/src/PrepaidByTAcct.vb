@@ -20,8 +20,7 @@ Public Class PrepaidByTAcct
     Private mIncludePrior As Boolean = True
     Private mIncludeCurrent As Boolean = True
     ''' <summary>
-    ''' Running totals. Nothing in this class resets them, so each call to RunHTMLReport adds onto
-    ''' the values left by an earlier call.
+    ''' Running totals. RunHTMLReport resets them at the start of each call.
     ''' </summary>
     Private mTotalCount As Integer = 0
     Private mTotalSum As Decimal = 0
@@ -123,6 +122,8 @@ System.Reflection.MethodInfo.GetCurrentMethod(),
 "Shared.Report Execution", True)
         Dim sw As Stopwatch = Stopwatch.StartNew()
         Try
+            mTotalCount = 0
+            mTotalSum = 0
             ' A user definition selects the configurable layout. Without one, the hard-coded
             ' layout in the Else branch is built.
             If Not mURD Is Nothing Then
