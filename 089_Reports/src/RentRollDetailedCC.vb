@@ -386,10 +386,10 @@ Public Class RentRollDetailedCC
                 ' ct is reset so the first data column does not inherit the class left over from
                 ' the header loop.
                 ct = UserReportDefinition.ColumnTypes.Blank
+                For i As Integer = 0 To mURD.URDColumns1.Count - 1
+                    arTotals.Add(0D)
+                Next
                 For Each drRow As DataRow In drRows
-                    For i As Integer = 0 To mURD.URDColumns1.Count - 1
-                        arTotals.Add(0D)
-                    Next
 
                     If bShowDetail Then
                         HTML.Append("<tr>")
@@ -447,10 +447,10 @@ Public Class RentRollDetailedCC
                                     HTML.Append(vbCrLf)
                                 ElseIf bDate Then
                                     ' Date cells get their centering from the inner div.
-                                    HTML.Append("<td class=""" & ct.ToString & """ text-align=""" & sAlign & """><div style=""text-align: center;"">" & col.GetColumnValue(drRow, mURD.PriorOwnerField, UserReportDefinition.ColumnTypes.Blank) & "</div></td>")
+                                    HTML.Append("<td class=""" & ct.ToString & """ align=""" & sAlign & """><div style=""text-align: center;"">" & col.GetColumnValue(drRow, mURD.PriorOwnerField, UserReportDefinition.ColumnTypes.Blank) & "</div></td>")
                                     HTML.Append(vbCrLf)
                                 Else
-                                    HTML.Append("<td class=""" & ct.ToString & """ text-align=""" & sAlign & """>" & col.GetColumnValue(drRow, mURD.PriorOwnerField, UserReportDefinition.ColumnTypes.Blank) & "</td>")
+                                    HTML.Append("<td class=""" & ct.ToString & """ align=""" & sAlign & """>" & col.GetColumnValue(drRow, mURD.PriorOwnerField, UserReportDefinition.ColumnTypes.Blank) & "</td>")
                                     HTML.Append(vbCrLf)
                                 End If
                             End If
@@ -636,6 +636,8 @@ Public Class RentRollDetailedCC
                                 unitSQFT = unitSQFT + xNullFunctions.iNull(row.Item("BillableSQFT"))
                             Case -3
                                 amount = Round(CDec(totalAmount * xNullFunctions.decNull(row.Item("BillingValue"))), 2)
+                            Case -4
+                                amount = 0
                             Case Is > 0
                                 amount = Round(totalAmount * Round(xNullFunctions.decNull(row.Item("Ownership")) / 100, 8), 2)
                             Case Else
@@ -870,6 +872,7 @@ Public Class RentRollDetailedCC
                             amount = Round(CDec(totalAmount * xNullFunctions.decNull(mainRow.Item("BillingValue"))), 2)
                         Case -4
                             'This is a special calculation. Was decided to handle these items on the payables side, so they dont show as outstanding charges here.
+                            amount = 0
                         Case Is > 0
                             ' A type above 0 charges by ownership. The percentage becomes a
                             ' fraction rounded to 8 places before the amount is rounded to cents.
@@ -955,7 +958,7 @@ Public Class RentRollDetailedCC
         ' When the scalar lookup returns False, the cost per square foot stays 0. Every
         ' square-footage charge for this record then renders as 0.00, and that zero is cached
         ' below like any other result.
-        If DT.SelectScalarInteger(strSQL, decTotalSQFT, "") Then
+        If DT.SelectScalarInteger(strSQL, decTotalSQFT, "") AndAlso decTotalSQFT <> 0 Then
             CSFT = Amount / decTotalSQFT
         End If
 
