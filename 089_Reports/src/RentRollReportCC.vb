@@ -427,6 +427,7 @@ Public Class RentRollReportCC : Inherits CommonClasses.ReportBase
           If includeRow Then
             HTML.Append("<tr>")
             accountCount += 1
+            lColumnType = UserReportDefinition.ColumnTypes.Blank
             For Each col As UserReportDefinition.URDCol In mURD.URDColumns1
               If col.Include Then
                 ' A Blank column takes its CSS class from the type last seen in a non-blank
@@ -514,6 +515,7 @@ Public Class RentRollReportCC : Inherits CommonClasses.ReportBase
 
         Next
         HTML.Append("<tr>")
+        lColumnType = UserReportDefinition.ColumnTypes.Blank
         ' With no rows in this cost center the totals list is still empty, so zeros are added to
         ' print 0 totals instead of failing on the index.
         If arIncludedRows.Count <= 0 Then
