@@ -288,7 +288,7 @@ Partial Public Class frmReportDefinition
             If mURD.BaseType = AlmeVo.Enums.ReportTypes.OwnerNames Then
                 chkIncludeVacant.Visible = True
                 chkHomeownerOverride.Visible = True
-                For Each URP As UserReportProperty In mURD.PropertyList
+                For Each URP As UserReportProperty In If(mURD.PropertyList, New List(Of UserReportProperty))
                     If URP.PropertyType = ReportProperties.IncludeVacant Then
                         bFound = True
                         idx = mURD.PropertyList.IndexOf(URP)
@@ -303,7 +303,7 @@ Partial Public Class frmReportDefinition
 
                 bFound = False
                 idx = 0
-                For Each URP As UserReportProperty In mURD.PropertyList
+                For Each URP As UserReportProperty In If(mURD.PropertyList, New List(Of UserReportProperty))
                     If URP.PropertyType = ReportProperties.OverridePhoneEmail Then
                         bFound = True
                         idx = mURD.PropertyList.IndexOf(URP)
@@ -321,7 +321,7 @@ Partial Public Class frmReportDefinition
             ' The grouping choice applies only to the property checklist report.
             If mURD.BaseType = AlmeVo.Enums.ReportTypes.PropertyChecklist Then
                 pnlGroupBy.Visible = True
-                For Each URP As UserReportProperty In mURD.PropertyList
+                For Each URP As UserReportProperty In If(mURD.PropertyList, New List(Of UserReportProperty))
                     If URP.PropertyType = ReportProperties.GroupByPayee Then
                         bFound = True
                         idx = mURD.PropertyList.IndexOf(URP)
@@ -339,7 +339,7 @@ Partial Public Class frmReportDefinition
         SortOptions()
     End Sub
 
-    Private Sub dgColumns_Click(sender As Object, e As DataGridViewCellMouseEventArgs) Handles dgColumns.Click
+    Private Sub dgColumns_Click(sender As Object, e As EventArgs) Handles dgColumns.Click
 
     End Sub
 End Class
