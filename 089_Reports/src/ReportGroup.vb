@@ -119,6 +119,7 @@ Public Class ReportGroup
             Return mSendEmail
         End Get
         Set(ByVal value As Boolean)
+            If mSendEmail <> value Then mBChanged = True
             mSendEmail = value
         End Set
     End Property
@@ -128,6 +129,7 @@ Public Class ReportGroup
             Return mEmailAddresses
         End Get
         Set(ByVal value As String)
+            If mEmailAddresses <> value Then mBChanged = True
             mEmailAddresses = value
         End Set
     End Property
@@ -137,6 +139,7 @@ Public Class ReportGroup
             Return mPostToWeb
         End Get
         Set(ByVal value As Boolean)
+            If mPostToWeb <> value Then mBChanged = True
             mPostToWeb = value
         End Set
     End Property
@@ -146,6 +149,7 @@ Public Class ReportGroup
             Return mWebCategoryID
         End Get
         Set(ByVal value As Integer)
+            If mWebCategoryID <> value Then mBChanged = True
             mWebCategoryID = value
         End Set
     End Property
@@ -155,6 +159,7 @@ Public Class ReportGroup
             Return mUseDynamicFolder
         End Get
         Set(ByVal value As Boolean)
+            If mUseDynamicFolder <> value Then mBChanged = True
             mUseDynamicFolder = value
         End Set
     End Property
@@ -164,6 +169,7 @@ Public Class ReportGroup
             Return mDynamicFolderFormat
         End Get
         Set(ByVal value As String)
+            If mDynamicFolderFormat <> value Then mBChanged = True
             mDynamicFolderFormat = value
         End Set
     End Property
@@ -173,6 +179,7 @@ Public Class ReportGroup
             Return mResale
         End Get
         Set(ByVal value As Boolean)
+            If mResale <> value Then mBChanged = True
             mResale = value
         End Set
     End Property
@@ -182,6 +189,7 @@ Public Class ReportGroup
             Return mOverwriteReport
         End Get
         Set(ByVal value As Boolean)
+            If mOverwriteReport <> value Then mBChanged = True
             mOverwriteReport = value
         End Set
     End Property
@@ -196,6 +204,7 @@ Public Class ReportGroup
     ''' </summary>
     Public Sub New(iClientID As Integer)
         mARChildReports = New ArrayList
+        mARMasterChildReports = New ArrayList
         mIsLoaded = True
         mBChanged = True
     End Sub
@@ -375,9 +384,8 @@ Public Class ReportGroup
 
         Try
             Try
-                ' Only mBChanged gates the write. The delivery setters don't set it, so changing
-                ' only those leaves Changed False, and Save or SaveOverride returns True without
-                ' writing.
+                ' Only mBChanged gates the write. The delivery setters also set it when a value
+                ' changes.
                 If Not mBChanged Then Return True
 
                 Dim prms() As OleDbParameter = LoadDBParams()
