@@ -353,7 +353,7 @@ Public Class ReserveStatement
   Private Function GetAddress(dr As DataRow) As String
     Dim address As String = ""
     If xNullFunctions.sNull(dr("Address1"), 0, True) <> "" Then address &= xNullFunctions.sNull(dr("Address1"), 0, True)
-    If xNullFunctions.sNull(dr("Address1"), 0, True) <> "" Then address = address & IIf(address = "", "", " ") & xNullFunctions.sNull(dr("Address1"), 0, True)
+    If xNullFunctions.sNull(dr("Address2"), 0, True) <> "" Then address = address & IIf(address = "", "", " ") & xNullFunctions.sNull(dr("Address2"), 0, True)
     Return address
   End Function
 
