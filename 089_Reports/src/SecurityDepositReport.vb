@@ -255,8 +255,8 @@ Public Class SecurityDepositReport
 				html.Append("</tr>")
 
 				html.Append("<tr><td>&nbsp;</td></tr>")
-				html.Append("<tr>")
-				html.Append("</td></tr></table>")
+				html.Append("</table>")
+				html.Append("</td></tr>")
 				html.Append("</table>")
 				html.Append(vbNewLine)
 				html.Append("</body></html>")
