@@ -294,18 +294,23 @@ Public Class SignInSheet
                         End If
                     Next
                     ' Each non-primary is appended to the first primary with the same
-                    ' UnitAccountID. A non-primary with no such primary is dropped, because only
-                    ' the primaries list is kept.
+                    ' UnitAccountID. A non-primary with no such primary is kept as its own row where
+                    ' it stands, and later owners of that unit are appended to it.
                     For Each ou2 As SignInSheetItem In ar2
+                        Dim bMatched As Boolean = False
                         For Each ou As SignInSheetItem In ar
                             If ou.UnitAccountID = ou2.UnitAccountID Then
                                 ou.Name &= "<br />" & ou2.Name
+                                bMatched = True
                                 Exit For
                             End If
                         Next
+                        If Not bMatched Then ar.Add(ou2)
                     Next
 
-                    arSignInItems = ar
+                    For Each ou2 As SignInSheetItem In ar2
+                        If Not ar.Contains(ou2) Then arSignInItems.Remove(ou2)
+                    Next
 
                 End If
             End If
