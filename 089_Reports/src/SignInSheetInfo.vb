@@ -145,8 +145,8 @@ Public Class AddressSorter
                 Else
                     ' Units compare as numbers only when both parse as Int32, so "2" sorts before
                     ' "10". An empty, Nothing, non-numeric or overflowing unit on either side
-                    ' makes Parse throw. That sends both units to the string comparison below,
-                    ' where "10A" sorts before "2".
+                    ' makes Parse throw. Then missing units sort first, numeric units next, and
+                    ' the rest by string comparison, so "10A" sorts after "2" and "10".
                     Dim UnitOK As Boolean = True
 
                     Try
@@ -171,7 +171,11 @@ Public Class AddressSorter
                         End If
                     Else
                         ' In VB a Nothing string equals "", so two missing units count as equal.
-                        If CType(x, SignInSheetItem).UnitNumber <> "" Or CType(y, SignInSheetItem).UnitNumber <> "" Then
+                        Dim Rank_1 As Integer = If(CType(x, SignInSheetItem).UnitNumber = "", 0, If(System.Int32.TryParse(CType(x, SignInSheetItem).UnitNumber, Unit_1), 1, 2))
+                        Dim Rank_2 As Integer = If(CType(y, SignInSheetItem).UnitNumber = "", 0, If(System.Int32.TryParse(CType(y, SignInSheetItem).UnitNumber, Unit_2), 1, 2))
+                        If Rank_1 <> Rank_2 Then
+                            TestValue = Rank_1.CompareTo(Rank_2)
+                        ElseIf CType(x, SignInSheetItem).UnitNumber <> "" Or CType(y, SignInSheetItem).UnitNumber <> "" Then
                             TestValue = String.Compare(CType(x, SignInSheetItem).UnitNumber,
                              CType(y, SignInSheetItem).UnitNumber)
                         Else
@@ -324,7 +328,11 @@ Public Class MailingAddressSorter
                             TestValue = 0
                         End If
                     Else
-                        If CType(x, SignInSheetItem).UnitNumber <> "" Or CType(y, SignInSheetItem).UnitNumber <> "" Then
+                        Dim Rank_1 As Integer = If(CType(x, SignInSheetItem).UnitNumber = "", 0, If(System.Int32.TryParse(CType(x, SignInSheetItem).UnitNumber, Unit_1), 1, 2))
+                        Dim Rank_2 As Integer = If(CType(y, SignInSheetItem).UnitNumber = "", 0, If(System.Int32.TryParse(CType(y, SignInSheetItem).UnitNumber, Unit_2), 1, 2))
+                        If Rank_1 <> Rank_2 Then
+                            TestValue = Rank_1.CompareTo(Rank_2)
+                        ElseIf CType(x, SignInSheetItem).UnitNumber <> "" Or CType(y, SignInSheetItem).UnitNumber <> "" Then
                             TestValue = String.Compare(CType(x, SignInSheetItem).UnitNumber,
                              CType(y, SignInSheetItem).UnitNumber)
                         Else
