@@ -174,7 +174,7 @@ Public Class TimeTrackingReport
                             ' then the time text. The whole line is encoded once after it is
                             ' built.
                             xGLNumber = CDate(xNullFunctions.dNull(xDRt("EntryDate"))).ToShortDateString & "-" &
-                                            xNullFunctions.sNull(xDRt("WorkUserName")) & "  " & xNullFunctions.sNull(xDR("TimeSpent"))
+                                            xNullFunctions.sNull(xDRt("WorkUserName")) & "  " & xNullFunctions.sNull(xDRt("TimeSpent"))
                             xGLNumber = System.Net.WebUtility.HtmlEncode(xGLNumber)
 
                             myReportBody.Append("<tr>")
