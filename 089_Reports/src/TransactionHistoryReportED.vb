@@ -62,7 +62,7 @@ Public Class TransactionHistoryReportED
                         sHTML.AppendLine("<html xmlns=""http://www.w3.org/1999/xhtml"">")
                         ' fPrint hides the lPrint and lClose elements only for the print call and
                         ' shows them again afterwards, so they do not appear on paper.
-                        sHTML.AppendLine("<head><title>" & ReportTitle & "</title><script language=""javascript"" type=""text/javascript""> function fPrint(){ document.all.lPrint.style.visibility = ""hidden""; document.all.lClose.style.visibility = ""hidden""; window.print(); document.all.lPrint.style.visibility = ""visible""; document.all.lClose.style.visibility = ""visible"";}")
+                        sHTML.AppendLine("<head><title>" & System.Net.WebUtility.HtmlEncode(ReportTitle) & "</title><script language=""javascript"" type=""text/javascript""> function fPrint(){ document.all.lPrint.style.visibility = ""hidden""; document.all.lClose.style.visibility = ""hidden""; window.print(); document.all.lPrint.style.visibility = ""visible""; document.all.lClose.style.visibility = ""visible"";}")
                         sHTML.AppendLine("</script> </head><body>")
                         sHTML.AppendLine("<style type=""text/css"">")
                         ' mso-number-format:\@ makes Excel read the cells as text when the HTML is
@@ -86,23 +86,23 @@ Public Class TransactionHistoryReportED
                         ' keeps the header as wide as the data rows. This assumes the table has at
                         ' least two columns.
                         leftColSpan = mTable.Columns.Count - rightColSpan
-                        sHTML.AppendLine("<tr><td class=""header"" colspan=""" & mTable.Columns.Count & """>" & ReportTitle & "</td></tr>")
-                        If ClientName <> "" Then sHTML.AppendLine("<tr><td class=""header"" colspan=""" & mTable.Columns.Count & """>" & ClientName & "</td></tr>")
-                        If mTransAccount <> "" Then sHTML.AppendLine("<tr><td class=""header"" colspan=""" & mTable.Columns.Count & """>Account#: " & mTransAccount & "</td></tr>")
-                        sHTML.AppendLine("<tr><td class=""headerL"" align=""left"" colspan=""" & leftColSpan.ToString & """>" & mDisplayName & "</td>")
+                        sHTML.AppendLine("<tr><td class=""header"" colspan=""" & mTable.Columns.Count & """>" & System.Net.WebUtility.HtmlEncode(ReportTitle) & "</td></tr>")
+                        If ClientName <> "" Then sHTML.AppendLine("<tr><td class=""header"" colspan=""" & mTable.Columns.Count & """>" & System.Net.WebUtility.HtmlEncode(ClientName) & "</td></tr>")
+                        If mTransAccount <> "" Then sHTML.AppendLine("<tr><td class=""header"" colspan=""" & mTable.Columns.Count & """>Account#: " & System.Net.WebUtility.HtmlEncode(mTransAccount) & "</td></tr>")
+                        sHTML.AppendLine("<tr><td class=""headerL"" align=""left"" colspan=""" & leftColSpan.ToString & """>" & System.Net.WebUtility.HtmlEncode(mDisplayName) & "</td>")
                         sHTML.AppendLine("<td class=""headerL"" align=""left"" colspan=""" & rightColSpan.ToString & """><u>Property Address</u></td></tr>")
                         ' The unit number is appended only when it is present, for example "100
                         ' Main St #12".
-                        sHTML.AppendLine("<tr><td class=""headerL"" align=""left"" colspan=""" & leftColSpan.ToString & """>" & mMailingAddress1 & IIf(mMailingUnitNumber <> "", " #" & mMailingUnitNumber, "") & "</td>")
-                        sHTML.AppendLine("<td class=""headerL"" align=""right"" colspan=""" & rightColSpan.ToString & """>" & mUnitAddress1 & IIf(mUnitUnitNumber <> "", " #" & mUnitUnitNumber, "") & "</td></tr>")
+                        sHTML.AppendLine("<tr><td class=""headerL"" align=""left"" colspan=""" & leftColSpan.ToString & """>" & System.Net.WebUtility.HtmlEncode(mMailingAddress1) & IIf(mMailingUnitNumber <> "", " #" & System.Net.WebUtility.HtmlEncode(mMailingUnitNumber), "") & "</td>")
+                        sHTML.AppendLine("<td class=""headerL"" align=""right"" colspan=""" & rightColSpan.ToString & """>" & System.Net.WebUtility.HtmlEncode(mUnitAddress1) & IIf(mUnitUnitNumber <> "", " #" & System.Net.WebUtility.HtmlEncode(mUnitUnitNumber), "") & "</td></tr>")
                         ' The second address row is written when either side has a second line.
                         ' The empty side becomes a blank cell so both columns stay aligned.
                         If mMailingAddress2 <> "" Or mUnitAddress2 <> "" Then
-                            sHTML.AppendLine("<tr><td class=""headerL"" align=""left"" colspan=""" & leftColSpan.ToString & """>" & mMailingAddress2 & "</td>")
-                            sHTML.AppendLine("<td class=""headerL"" align=""right"" colspan=""" & rightColSpan.ToString & """>" & mUnitAddress2 & "</td></tr>")
+                            sHTML.AppendLine("<tr><td class=""headerL"" align=""left"" colspan=""" & leftColSpan.ToString & """>" & System.Net.WebUtility.HtmlEncode(mMailingAddress2) & "</td>")
+                            sHTML.AppendLine("<td class=""headerL"" align=""right"" colspan=""" & rightColSpan.ToString & """>" & System.Net.WebUtility.HtmlEncode(mUnitAddress2) & "</td></tr>")
                         End If
-                        sHTML.AppendLine("<tr><td class=""headerL"" align=""left"" colspan=""" & leftColSpan.ToString & """>" & mMailingCSZ & "</td>")
-                        sHTML.AppendLine("<td class=""headerL"" align=""right"" colspan=""" & rightColSpan.ToString & """>" & mUnitCSV & "</td></tr>")
+                        sHTML.AppendLine("<tr><td class=""headerL"" align=""left"" colspan=""" & leftColSpan.ToString & """>" & System.Net.WebUtility.HtmlEncode(mMailingCSZ) & "</td>")
+                        sHTML.AppendLine("<td class=""headerL"" align=""right"" colspan=""" & rightColSpan.ToString & """>" & System.Net.WebUtility.HtmlEncode(mUnitCSV) & "</td></tr>")
                         sHTML.AppendLine("<tr><td>&nbsp;</td></tr>")
 
                         sHTML.AppendLine("<tr>")
@@ -116,7 +116,7 @@ Public Class TransactionHistoryReportED
                             Else
                                 sHTML.AppendLine("<th align=""left"">")
                             End If
-                            sHTML.AppendLine(dgvc.ColumnName & "</th>")
+                            sHTML.AppendLine(System.Net.WebUtility.HtmlEncode(dgvc.ColumnName) & "</th>")
                         Next
 
                         sHTML.AppendLine("</tr>")
@@ -136,7 +136,7 @@ Public Class TransactionHistoryReportED
                                         ' the stored text, without currency formatting, so a value
                                         ' that is already formatted or is not a number still
                                         ' appears as given.
-                                        sHTML.AppendLine(xNullFunctions.sNull(dgVR(dgvc.ColumnName), , True) & "</td>")
+                                        sHTML.AppendLine(System.Net.WebUtility.HtmlEncode(xNullFunctions.sNull(dgVR(dgvc.ColumnName), , True)) & "</td>")
                                     Else
                                         ' Two decimals with a leading zero, in the current
                                         ' culture. Under en-US, 1234.5 prints as $1,234.50 and 0.5
@@ -145,7 +145,7 @@ Public Class TransactionHistoryReportED
                                     End If
                                 Else
                                     sHTML.AppendLine("<td align=""left"">")
-                                    sHTML.AppendLine(xNullFunctions.sNull(dgVR(dgvc.ColumnName), , True) & "</td>")
+                                    sHTML.AppendLine(System.Net.WebUtility.HtmlEncode(xNullFunctions.sNull(dgVR(dgvc.ColumnName), , True)) & "</td>")
                                 End If
                             Next
 
