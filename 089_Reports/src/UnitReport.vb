@@ -137,11 +137,12 @@ Public Class UnitReport
           End If
         End If
 
-        ' Cells follow the same class rule as the headers. eColType is not reset per row, so a
-        ' row's leading blank cell takes the last type from the previous row.
+        ' Cells follow the same class rule as the headers. eColType is reset per row, so a
+        ' row's leading blank cell gets "Blank".
         eColType = UserReportDefinition.ColumnTypes.Blank
         For Each dr2 As DataRow In drAL
           sb.Append("<tr>")
+          eColType = UserReportDefinition.ColumnTypes.Blank
           For Each oCol As UserReportDefinition.URDCol In mURD.URDColumns1
             If oCol.Include Then
               If oCol.ColumnType <> UserReportDefinition.ColumnTypes.Blank Then
