@@ -163,7 +163,7 @@ Public Class UserReportDefinition
                 LoadReportDefinition()
             End If
 
-            If mVisColCount = 0 Then
+            If mVisColCount = 0 AndAlso mURDColumns IsNot Nothing Then
                 For Each ur As URDCol In mURDColumns
                     If ur.Include Then
                         mVisColCount += 1
@@ -181,7 +181,7 @@ Public Class UserReportDefinition
                 LoadReportDefinition()
             End If
 
-            If mVisBlankColCount = 0 Then
+            If mVisBlankColCount = 0 AndAlso mURDColumns IsNot Nothing Then
                 For Each ur As URDCol In mURDColumns
                     If ur.Include And ur.ColumnType = ColumnTypes.Blank Then
                         mVisBlankColCount += 1
@@ -199,7 +199,7 @@ Public Class UserReportDefinition
             If Not mbLoaded Then
                 LoadReportDefinition()
             End If
-            If mVisNormColCount = 0 Then
+            If mVisNormColCount = 0 AndAlso mURDColumns IsNot Nothing Then
                 For Each ur As URDCol In mURDColumns
                     If ur.Include And ur.ColumnType <> ColumnTypes.Blank Then
                         mVisNormColCount += 1
@@ -405,6 +405,7 @@ Public Class UserReportDefinition
     End Sub
 
     Public Sub New(ByVal DR As DataRow, ByVal cDS As DataSet)
+        mArReportFormatSettings = New ArrayList
         LoadReportDefinition(DR, cDS)
     End Sub
     Private Sub LoadReportDefinition()
@@ -659,12 +660,14 @@ Public Class UserReportDefinition
                 End If
             Next
             'now the columns
-            For Each urdC As URDCol In mURDColumns
-                urdC.URDID = mID
-                If Not urdC.Save(erMsg) Then
-                    Return False
-                End If
-            Next
+            If mURDColumns IsNot Nothing Then
+                For Each urdC As URDCol In mURDColumns
+                    urdC.URDID = mID
+                    If Not urdC.Save(erMsg) Then
+                        Return False
+                    End If
+                Next
+            End If
             If mPropertyList IsNot Nothing Then
                 For Each prop As UserReportProperty In mPropertyList
                     If Not prop.Save(mID, erMsg) Then
