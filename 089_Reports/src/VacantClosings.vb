@@ -233,10 +233,11 @@ Inherits ReportBase
                 Next
 
                 sb.Append("<tr><td>&nbsp;</td></tr>")
-                sb.Append("</td></tr></table>")
+                sb.Append("</table></td></tr></table>")
 
                 sb.Append("<p class=""break"">")
 
+                sb.Append("<table width = ""100%"" border = ""0"">")
                 sb.Append("<tr><td><table width=""100%"" class=""bodyStyle"" cellspacing=""0"" cellpadding=""2"" border=""0"">")
 
 
@@ -301,7 +302,7 @@ Inherits ReportBase
                 Next
 
                 sb.Append("<tr><td>&nbsp;</td></tr>")
-                sb.Append("</td></tr></table>")
+                sb.Append("</table></td></tr>")
 
                 sb.Append("</table>")
                 sb.Append(vbNewLine)
