@@ -266,7 +266,7 @@ Public Class Vendor1099AllDetailsHomeReport
 
 							' iClient is 0 only before the first row, so no client total is
 							' written ahead of the first group.
-							If AlmeVo.xNullFunctions.iNull(drCompany("ClientID"), 0, True) <> iClient AndAlso iClient <> 0 Then
+							If (AlmeVo.xNullFunctions.iNull(drCompany("ClientID"), 0, True) <> iClient OrElse AlmeVo.xNullFunctions.iNull(drCompany("VendorID"), 0, True) <> iFirm) AndAlso iClient <> 0 Then
 								sb.Append("<tr><td colspan = """ & (iColumns - 1).ToString & """ align=""right""><b>" & WebUtility.HtmlEncode(sClientTitle) & " Total:<b></td>")
 								sb.Append(ControlChars.NewLine)
 								sb.Append("<td align = ""right""><b>" & FormatCurrency(dClientTotal, 2) & "</b></td></tr>")
@@ -292,6 +292,7 @@ Public Class Vendor1099AllDetailsHomeReport
 									sb.Append("<p class=""break""></p>")
 									sb.Append(ControlChars.NewLine)
 									dFirmTotal = 0
+									iClient = 0
 								End If
 
 								sb.Append("<table width=""100%"" class=""bodyStyle"" cellspacing=""0"" cellpadding=""0"" border=""0"">")
@@ -341,8 +342,9 @@ Public Class Vendor1099AllDetailsHomeReport
 							End If
 
 							' Balance-forward lines print only when the client differs from the
-							' previous row. For a run of consecutive rows of the same client they
-							' therefore appear once, ahead of that client's checks.
+							' previous row or a new vendor has begun. For a run of consecutive rows
+							' of the same client and vendor they therefore appear once, ahead of
+							' that client's checks.
 							If Not iClient = AlmeVo.xNullFunctions.iNull(drCompany("ClientID"), 0, True) Then
 								Dim dsBalanceForwards() As DataRow = mDS.Tables("BalanceForwards").Select("ClientID = " & AlmeVo.xNullFunctions.iNull(drCompany("ClientID"), 1, True) & " AND VendorID = " & AlmeVo.xNullFunctions.iNull(drCompany("VendorID"), 1, True))
 								For i As Integer = 0 To dsBalanceForwards.Length - 1
@@ -486,6 +488,7 @@ Public Class Vendor1099AllDetailsHomeReport
 									sb.Append("<tr><td colspan = """ & (iColumns - 1).ToString & """ align=""right"">&nbsp;</td></tr>")
 									sb.Append(ControlChars.NewLine)
 									dFirmTotal = 0
+									iFirm = 0
 								End If
 
 								' iCurrentFirm is 0 only before the first client, so the first
