@@ -112,7 +112,7 @@ Public Class Vendor1099AllDetailsReport
              ' The client subtotal is written before the vendor check, so a vendor's last client
              ' subtotal comes before that vendor's total and the closing table tag. lClientID is 0
              ' only before the first row, so no subtotal is written then.
-             If AlmeVo.xNullFunctions.iNull(dRow("ClientID"), 0) <> lClientID AndAlso lClientID <> 0 Then
+             If (AlmeVo.xNullFunctions.iNull(dRow("ClientID"), 0) <> lClientID OrElse AlmeVo.xNullFunctions.iNull(dRow("VendorID"), 0) <> lVendorID) AndAlso lClientID <> 0 Then
                  ' write out client total
                  AddHTML = "<tr><td colspan = """ & (CInt(iColCount) - 1).ToString & """ align=""right""><b>" & lPrevClient & " Total:<b></td>" & vbCrLf
                  AddHTML = "<td align = ""right""><b>" & FormatCurrency(decClientTotals, 2) & "</b></td></tr>" & vbCrLf
@@ -129,6 +129,7 @@ Public Class Vendor1099AllDetailsReport
                      AddHTML = "</table>" & vbCrLf
                      AddHTML = "<p class=""break""></p>" & vbCrLf
                      decTotals = 0.0
+                     lClientID = 0
                  End If
                  ' write out new header
                  AddHTML = "<table width=""100%"" class=""bodyStyle"" cellspacing=""0"" cellpadding=""0"" border=""0"">" & vbCrLf
