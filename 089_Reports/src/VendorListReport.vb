@@ -141,7 +141,7 @@ Public Class VendorListReport
                         sbHTML.Append(vbCrLf)       'cr
                         For i = 0 To (lineValues.Length - 1)
                             sbHTML.Append("<td align=" & """left" & """ valign=" & """top" & """>")
-                            sbHTML.Append(lineValues(i))
+                            sbHTML.Append(System.Net.WebUtility.HtmlEncode(lineValues(i)))
                             sbHTML.Append("</td>")
                             sbHTML.Append(vbCrLf)       'cr
                         Next
