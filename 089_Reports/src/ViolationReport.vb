@@ -785,9 +785,6 @@ Public Class ViolationReport
                         stmBLOBData.Write(bytBLOB, 0, bytBLOB.Length)
 
                         imgPic = New Bitmap(stmBLOBData)
-                        stmBLOBData.Close()
-                        stmBLOBData.Dispose()
-                        stmBLOBData = Nothing
                         GCwrap.Collect()
 
                         Dim width As Decimal
@@ -810,12 +807,18 @@ Public Class ViolationReport
                         End If
 
 
-                        Dim myBitmap As Bitmap = New Bitmap(imgPic)
-                        Dim ia As System.Drawing.Image.GetThumbnailImageAbort
-                        ia = New System.Drawing.Image.GetThumbnailImageAbort(AddressOf Me.ThumbnailCallback)
-                        myBitmap.GetThumbnailImage(Convert.ToInt32(width), Convert.ToInt32(height), ia, System.IntPtr.Zero).Save(gUserSettingsPath & "PicRecs\" & xNullFunctions.iNull(dr("PicRecID")) & ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+                        Using myBitmap As Bitmap = New Bitmap(imgPic)
+                            Dim ia As System.Drawing.Image.GetThumbnailImageAbort
+                            ia = New System.Drawing.Image.GetThumbnailImageAbort(AddressOf Me.ThumbnailCallback)
+                            Using thumb As System.Drawing.Image = myBitmap.GetThumbnailImage(Convert.ToInt32(width), Convert.ToInt32(height), ia, System.IntPtr.Zero)
+                                thumb.Save(gUserSettingsPath & "PicRecs\" & xNullFunctions.iNull(dr("PicRecID")) & ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+                            End Using
+                        End Using
                         imgPic.Dispose()
                         imgPic = Nothing
+                        stmBLOBData.Close()
+                        stmBLOBData.Dispose()
+                        stmBLOBData = Nothing
                         GCwrap.Collect()
 
                         pics.Append("&nbsp;&nbsp;<img src=" & Chr(34) & "file:///")
@@ -837,6 +840,7 @@ Public Class ViolationReport
             Catch ex As Exception
 
                 sError = ex.Message
+                MethodTimeLogger.Fault(System.Reflection.MethodBase.GetCurrentMethod(), ex)
 
             End Try
 
