@@ -299,7 +299,7 @@ Public Class ClientClosingReport
                 sHTML.Append("<table width = ""100%"" border = ""0"">")
                 sHTML.Append(vbNewLine)
                 sHTML.Append("<tr><td><table width=""100%"" class=""bodyStyle"" cellspacing=""0"" cellpadding=""0"" border=""0"">")
-                Dim iNumCols As Integer = 10
+                Dim iNumCols As Integer = 4
                 sHTML.Append("<thead>")
                 sHTML.Append("<tr><td class=""header"" colspan=""")
                 sHTML.Append(iNumCols.ToString)
