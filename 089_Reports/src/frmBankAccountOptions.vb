@@ -148,7 +148,7 @@ Public Class frmBankAccountOptions
                 End If
                 ' Shown as number and name joined by " - ", for example "1234" and "Main" give
                 ' "1234 - Main".
-                nRow("colAccount") = xNullFunctions.sNull(oRow("AccountNumber"), 0, True) & IIf(xNullFunctions.sNull(oRow("AccountNumber"), 0, True) & xNullFunctions.sNull(oRow("AccountName"), 0, True) <> "", " - ", "") & xNullFunctions.sNull(oRow("AccountName"), 0, True)
+                nRow("colAccount") = xNullFunctions.sNull(oRow("AccountNumber"), 0, True) & IIf(xNullFunctions.sNull(oRow("AccountNumber"), 0, True) <> "" AndAlso xNullFunctions.sNull(oRow("AccountName"), 0, True) <> "", " - ", "") & xNullFunctions.sNull(oRow("AccountName"), 0, True)
                 nRow("colAccountID") = xNullFunctions.iNull(oRow("AccountID"), 0, True)
                 Me.dTable.Rows.Add(nRow)
             Next
