@@ -84,12 +84,16 @@ Public Class frmDefineReports
                     End If
                 End If
                 ' The copy reuses the selected row's object with its ID cleared, and the list is
-                ' rebuilt from the database right after, so no grid row keeps the renamed object.
+                ' rebuilt from the database right after, whether or not the save succeeds, so no
+                ' grid row keeps the renamed object.
                 urd.ID = 0
-                If Not urd.Save(erMsg) Then
-                    Return False
-                End If
-                Me.LoadDefinitions()
+                Try
+                    If Not urd.Save(erMsg) Then
+                        Return False
+                    End If
+                Finally
+                    Me.LoadDefinitions()
+                End Try
             End If
         Catch ex As Exception
             ' The full exception text, including the stack trace, goes into the message box.
