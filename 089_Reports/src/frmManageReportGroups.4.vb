@@ -28,7 +28,10 @@ Partial Public Class frmManageReportGroups
             c.Landscape = Not c.Landscape
             ' The landscape path never touches the Configured cell. Only the configure branch sets
             ' it.
-            c.SaveReportParams(mClientID, sError)
+            If Not c.SaveReportParams(mClientID, sError) Then
+                c.Landscape = Not c.Landscape
+                MsgBox(sError, MsgBoxStyle.Exclamation, AlmeVo.gBrandName)
+            End If
         ElseIf e.ColumnIndex = Me.colConfigure.Index And e.RowIndex > -1 Then
 
             ' The configure path casts the row Tag straight to ReportComboObj. A row tagged with a
@@ -318,6 +321,8 @@ Partial Public Class frmManageReportGroups
                     Dim manualCreated As Boolean = True
                     Dim recurringCreated As Boolean = True
                     Dim onetimeCreated As Boolean = False
+                    ' The dialog takes recurring, manual, one-time, active and inactive in that
+                    ' order, so each local holds the param that its position in the call needs.
                     For Each rp As ReportParam In r.ReportParams
                         If rp.ParamType = ReportParam.ParamTypes.ACHReportActive Then
                             recurringCreated = AlmeVo.bNull(rp.ParamValue)
@@ -1340,7 +1345,10 @@ Partial Public Class frmManageReportGroups
                     Dim excludeOptOut As Boolean = False
                     ' This branch has no options dialog. The opt-out count decides whether the
                     ' user is asked at all.
-                    DT.SelectScalarInteger("EXEC [GetOptOutCount] " & AlmeVo.xNullFunctions.iNull(mClientID, 1), optOut, sError)
+                    If Not DT.SelectScalarInteger("EXEC [GetOptOutCount] " & AlmeVo.xNullFunctions.iNull(mClientID, 1), optOut, sError) Then
+                        MsgBox(sError, MsgBoxStyle.Exclamation, gBrandName)
+                        Return
+                    End If
                     ' The prompt appears only when the count is above zero. With a count of 0 the
                     ' question is skipped and False is saved, so the report never excludes
                     ' contacts when none are opted out.
@@ -2656,6 +2664,7 @@ Partial Public Class frmManageReportGroups
                     ' Any result other than OK leaves here, including closing the window, not only
                     ' Cancel.
                     If fKB.ShowDialog <> DialogResult.OK Then Exit Sub
+                    r.ReportParams.Clear()
                     rp1 = New ReportParam
                     rp1.ClientID = mClientID
                     rp1.ParamType = ReportParam.ParamTypes.KBIncludeViolations
