@@ -141,6 +141,7 @@ Partial Public Class frmManageReportGroups
                     ' shows "Minutes > {Year}", while a static folder shows just "Minutes".
                     txtFolder.Text = GetWebDocFolder(obj.WebCategoryID) & IIf(obj.UseDynamicFolder = True And obj.DynamicFolderFormat <> "", " > " & obj.DynamicFolderFormat, "")
                 End If
+                f.Dispose()
             End If
         End If
     End Sub
@@ -172,6 +173,7 @@ Partial Public Class frmManageReportGroups
                     End If
                     obj.Changed = True
                 End If
+                f.Dispose()
             End If
         End If
     End Sub
@@ -218,6 +220,7 @@ Partial Public Class frmManageReportGroups
                             myGroup.Changed = True
                         End If
                     End If
+                    frm.Dispose()
                 End If
             End If
         End If
