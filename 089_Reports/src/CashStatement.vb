@@ -29,8 +29,8 @@ Public Class CashStatement
         mEndDate = New Date(mEndDate.Year, mEndDate.Month, mEndDate.Day, 23, 59, 59)
     End Sub
     ''' <summary>
-    ''' Same as the first constructor, plus a user report definition. With it set, RunHTMLReport
-    ''' builds no page.
+    ''' Same as the first constructor, plus a user report definition. RunHTMLReport builds the same
+    ''' page with it.
     ''' </summary>
     Sub New(ByVal _cp As ConnectionParameters, ByVal iClientID As Integer, ByVal arAccountIDS As ArrayList, ByVal araccountnames As ArrayList, ByVal dStartDate As Date, ByVal dEndDate As Date, ByVal sReportName As String, ByVal sClientName As String, ByVal urd As UserReportDefinition)
         MyBase.New(_cp, Enums.ReportTypes.CashStatement)
@@ -305,14 +305,14 @@ Public Class CashStatement
 
     End Sub
     ''' <summary>
-    ''' The page is built only when no user report definition was given. mHTML is set only after the
+    ''' The page is built whether or not a user report definition was given. mHTML is set only after the
     ''' whole page is built, so a failure part way leaves its earlier value.
     ''' </summary>
     Public Overrides Function RunHTMLReport(ByRef erMsg As String) As Boolean
         LoggingService.MethodTimeLogger.Enter(Reflection.MethodBase.GetCurrentMethod, "Shared.Report Execution", True)
         Dim sw As Stopwatch = Stopwatch.StartNew
         Try
-            If mURD Is Nothing Then
+            If True Then
                 Try
                     Dim sb As New StringBuilder("<!DOCTYPE html PUBLIC ""-//W3C//DTD XHTML 1.0 Transitional//EN"" ""http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd"">")
 
