@@ -2314,14 +2314,16 @@ LANGUAGE sql STABLE AS $$
 $$;
 
 -- ContactBasedReport: "EXEC [LoadContactHomeownerReportData] <ClientID>" -> every contact of the client's accounts.
+DROP FUNCTION IF EXISTS LoadContactHomeownerReportData(integer);
 CREATE OR REPLACE FUNCTION LoadContactHomeownerReportData(p_ClientID integer)
 RETURNS TABLE (ContactID integer, UnitAccountID integer, UnitID integer, AccountNumber varchar, DisplayName varchar, Email varchar,
   PrimaryPhone varchar, IsCurrent boolean, IsOwner boolean, IsRenter boolean, IsOccupant boolean, IsPrimary boolean,
-  UnitNumber varchar, LotNumber integer, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar)
+  UnitNumber varchar, LotNumber integer, Address1 varchar, Address2 varchar, City varchar, State varchar, ZipCode varchar, Country varchar)
 LANGUAGE sql STABLE AS $$
   SELECT cr.ContactID, cr.UnitAccountID, cr.UnitID, ua.AccountNumber::varchar, cr.DisplayName::varchar, cr.Email1::varchar, cr.PrimaryPhone::varchar,
          cr.IsCurrent, coalesce(cr.IsOwner, false), coalesce(cr.Renter, false), coalesce(cr.IsOccupant, false), coalesce(cr.IsPrimary, false),
-         u.UnitNumber::varchar, u.LotNumber, u.Address1::varchar, u.Address2::varchar, u.City::varchar, u.State::varchar, u.ZipCode::varchar
+         u.UnitNumber::varchar, u.LotNumber, u.Address1::varchar, u.Address2::varchar, u.City::varchar, u.State::varchar, u.ZipCode::varchar,
+         u.Country::varchar
   FROM contact_rows cr JOIN UnitAccounts ua ON ua.UnitAccountID = cr.UnitAccountID JOIN Units u ON u.UnitID = cr.UnitID
   WHERE cr.ClientID = $1 ORDER BY u.LotNumber, u.UnitNumber, cr.IsPrimary DESC, cr.DisplayName
 $$;
