@@ -514,7 +514,7 @@ Public Class FullCheckRegisterReport : Inherits CommonClasses.ReportBase
                                 sb.Append(vbCrLf)
                             Next
 
-                            sb.Append("<tr><td>&nbsp;</td><tr>")
+                            sb.Append("<tr><td>&nbsp;</td></tr>")
                             sb.Append(vbCrLf)
                         End If
                     Next
