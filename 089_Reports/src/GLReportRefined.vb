@@ -768,7 +768,7 @@ Public Class GLReportRefined
                                         sb.Append(""">")
                                         sb.Append(FormatCurrency(decTransactionGrandBegining, 2))
                                         sb.AppendLine("</td>")
-                                    ElseIf urdc.ColumnType = UserReportDefinition.ColumnTypes.GLBalance Then
+                                    ElseIf urdc.ColumnType = UserReportDefinition.ColumnTypes.Blank Then
                                         sb.Append("<td  class=""total")
                                         sb.Append(dc.ToString)
                                         sb.AppendLine(""">&nbsp;</td>")
