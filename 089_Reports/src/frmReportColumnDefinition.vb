@@ -64,10 +64,10 @@ Public Class frmReportColumnDefinition
         sb.Append(";")
         sb.Append(IIf(mCurSection.Bold, "font-weight:bold;", ""))
         sb.Append(IIf(mCurSection.Italic, "font-style:italic;", ""))
-        ' Both flags write text-decoration; when both are set the later declaration wins, so the
-        ' preview shows only overline.
+        ' Both flags write text-decoration; when both are set the later declaration names both,
+        ' so the preview shows underline and overline.
         sb.Append(IIf(mCurSection.Underline1, "text-decoration:underline;", ""))
-        sb.Append(IIf(mCurSection.Overline, "text-decoration:overline;", ""))
+        sb.Append(IIf(mCurSection.Overline, IIf(mCurSection.Underline1, "text-decoration:underline overline;", "text-decoration:overline;"), ""))
         sb.Append("text-align:")
         sb.Append(mCurSection.TextAlignment)
         sb.Append(";")
