@@ -357,6 +357,7 @@ Public Class KnowledgeBaseReport
 
             End If
             sb.Append("</table></td></tr>")
+            sb.Append("</table></body></html>")
 
             ' The finished markup is stored in mHTML rather than returned. On success the method
             ' returns True and leaves erMsg unchanged.
